@@ -1,0 +1,7 @@
+Namespace InvoiceDataProviders
+''' <summary>
+''' This class declares no members.
+''' </summary>
+Public Class Common
+End Class
+End Namespace

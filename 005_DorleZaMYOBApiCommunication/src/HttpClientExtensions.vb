@@ -1,0 +1,25 @@
+Imports System.Net.Http
+
+Module HttpClientExtensions
+    <System.Runtime.CompilerServices.Extension> _
+    Public Function Patch(ByVal client As HttpClient, ByVal requestUri As Uri, ByVal iContent As HttpContent) As HttpResponseMessage
+        Dim method = New HttpMethod("PATCH")
+        Dim request = New HttpRequestMessage(method, requestUri) With {
+            .Content = iContent
+        }
+
+        Dim response = New HttpResponseMessage()
+
+        Try
+            ' This blocks on the async send. If the send throws, the blank response created above
+            ' is returned, and its default status is 200 OK with no content.
+            response = client.SendAsync(request).Result
+        Catch ex As Exception
+
+        End Try
+
+        Return response
+
+    End Function
+
+End Module

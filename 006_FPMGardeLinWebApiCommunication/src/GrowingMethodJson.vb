@@ -1,0 +1,18 @@
+''' <summary>
+''' Growing method, tied to a product group by ProductGroupCode.
+''' </summary>
+Public Class GrowingMethodJson
+    Inherits BaseMasterDataJson
+
+
+    Public Property ProductGroupCode() As String
+        Get
+            Return _ProductGroupCode
+        End Get
+        Set(ByVal value As String)
+            _ProductGroupCode = value
+        End Set
+    End Property
+    Private _ProductGroupCode As String
+
+End Class

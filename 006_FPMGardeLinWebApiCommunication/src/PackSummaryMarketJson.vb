@@ -1,0 +1,9 @@
+''' <summary>
+''' Pairs a production run with a market.
+''' </summary>
+Public Class PackSummaryMarketJson
+
+    Public Property ProductionRun As ProductionRunJson
+    Public Property Market As MarketJson
+
+End Class

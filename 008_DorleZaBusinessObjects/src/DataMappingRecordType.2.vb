@@ -1,0 +1,10 @@
+Imports System.ComponentModel.DataAnnotations
+Imports DorleZa.DapperObjects
+Imports Torvovia.Core.Helpers
+
+''' <summary> A data mapping record type. </summary>
+Partial Public Class DataMappingRecordType
+
+    Inherits BaseDataMappingRecordType
+
+End Class

@@ -1,0 +1,6 @@
+Imports Dapper
+Imports Z.BulkOperations
+
+Partial Public Class DeletedPack
+
+End Class

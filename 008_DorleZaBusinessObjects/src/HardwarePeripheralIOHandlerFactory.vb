@@ -1,0 +1,42 @@
+Public Class HardwarePeripheralIOHandlerFactory
+
+  ''' <summary>
+  ''' Pairs a weight-format reader with a connection type. An unknown format or comms id leaves that
+  ''' part Nothing instead of throwing, so callers must check both.
+  ''' </summary>
+  Public Shared Function GetHandlerInstance(hardwarePeripheral As HardwarePeripheral) As BusinessObjects.HardwarePeripheralIOHandler
+    Dim handler As New BusinessObjects.HardwarePeripheralIOHandler
+    Select Case hardwarePeripheral.HardwareDataFormatId
+      Case 1 : handler.InputHandler = New EvrenexScale()
+      Case 2 : handler.InputHandler = New PackingStationScale()
+      Case 3 : handler.InputHandler = New BrasaZacale()
+      Case 4 : handler.InputHandler = New EvvazoScale()
+      Case 5 : handler.InputHandler = New IxvinixScale()
+      Case 6 : handler.InputHandler = New ElvalinScale()
+      Case 7 : handler.InputHandler = New ANDScale()
+
+      Case Else : handler.InputHandler = Nothing
+    End Select
+
+    Select Case hardwarePeripheral.HardwareCommsMethodId
+      Case 1 : handler.CommsHandler = New TcpIpCommsHandler()
+      Case 2 : handler.CommsHandler = New SerialCommsHandler()
+      Case Else : handler.CommsHandler = Nothing
+    End Select
+
+
+    ' Serial and network settings are both always copied, whichever comms method was chosen; each
+    ' handler reads only the fields it uses.
+    Dim connectionSettings As New Interfaces.IHardwarePeripheralCommsHandler.ConnectionSettings
+    connectionSettings.ComPort = hardwarePeripheral.ComPort
+    connectionSettings.Baudrate = hardwarePeripheral.BaudRate
+    connectionSettings.ByteSize = hardwarePeripheral.DataBits
+    connectionSettings.Parity = hardwarePeripheral.Parity
+    connectionSettings.IpAddress = hardwarePeripheral.IpAddress
+    connectionSettings.IpPort = hardwarePeripheral.Port
+    handler.ConnectionSettings = connectionSettings
+
+    Return handler
+  End Function
+
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class PaymentRunStatus
+    Inherits PaymentRunStatusBase
+
+End Class

@@ -1,0 +1,7 @@
+Imports DorleZa.Interfaces.Logistics
+Imports DorleZa.Models.Logistics
+
+Partial Public Class SupplierAddress
+    Inherits SupplierAddressBase
+
+End Class

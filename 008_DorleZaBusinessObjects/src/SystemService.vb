@@ -1,0 +1,24 @@
+Imports DorleZa.Interfaces
+
+Public Class SystemService
+    Implements IFreshPackMultiSystemService
+
+    Private _servicesUri As Uri
+
+    Public Sub New(servicesUri As Uri)
+        _servicesUri = servicesUri
+    End Sub
+
+    ''' <summary>
+    ''' A new client is created for every call.
+    ''' </summary>
+    Private Function CreateServicesClient() As IFreshPackMultiServices
+        Return (New MultiServicesClient(_servicesUri)).Client()
+    End Function
+
+    Public Sub Recycle() Implements IFreshPackMultiSystemService.Recycle
+        ' Sends the Recycle request to the remote service.
+        CreateServicesClient.Recycle()
+    End Sub
+
+End Class

@@ -1,0 +1,228 @@
+Imports System.Data.Linq.SqlClient
+Imports System.Linq.Expressions
+Imports System.Reflection
+Imports DorleZa.Models
+
+Partial Public Class vw_CustomLabelData
+
+  ''' <summary>
+  ''' Maps a member of this view to the database column behind it, so filter expressions can be
+  ''' turned into column references. Only m.Name is read, so a member with one of these names on any
+  ''' type resolves to the same column. Each case text must match the property name, and each return
+  ''' value must match the column's spelling in the view.
+  ''' </summary>
+  Public Shared Function GetPropertysFieldName(m As MemberInfo) As String
+    ' A Nothing m fails here with a NullReferenceException before any case is tested. String cases
+    ' compare under the file's Option Compare setting. Under the default Binary setting the match
+    ' is case-sensitive, so "PackID" would not match the "PackId" case.
+    Select Case m.Name
+
+
+      ' Select Case takes the first case that matches. A repeated name further down could never be
+      ' reached, so check that a name is not already listed before adding it.
+      Case "PackNumber" : Return "PackNumber"
+      Case "PackedOnDate" : Return "PackedOnDate"
+      Case "BestBeforeDate" : Return "BestBeforeDate"
+      Case "DisplayUntilDate" : Return "DisplayUntilDate"
+      Case "FruitPerPack" : Return "FruitPerPack"
+      Case "CustomerBarcode" : Return "CustomerBarcode"
+      Case "VendorNumber" : Return "VendorNumber"
+      Case "FacilityCode" : Return "FacilityCode"
+      Case "ProductCode" : Return "ProductCode"
+      Case "ProductDescription" : Return "ProductDescription"
+      Case "BatchCode" : Return "BatchCode"
+      Case "ProduceCode" : Return "ProduceCode"
+      Case "ProductSizeCode" : Return "ProductSizeCode"
+      Case "ProductSizeDescription" : Return "ProductSizeDescription"
+      Case "GradeCode" : Return "GradeCode"
+      Case "GradeDescription" : Return "GradeDescription"
+      Case "ProduceDescription" : Return "ProduceDescription"
+      Case "FacilityDescription" : Return "FacilityDescription"
+      ' This is the first case where the column spelling differs from the property name only by
+      ' capitals ("PackId" gives "PackID"). Others include PalletId, PoNumber, MmCount, IcaNumber,
+      ' PackrunQcLot and the Gtin, Lidl and Orderline Tce ones. Copying the property name would
+      ' give the wrong spelling for these.
+      Case "PackId" : Return "PackID"
+      Case "VarietyCode" : Return "VarietyCode"
+      Case "VarietyDescription" : Return "VarietyDescription"
+      Case "IpNumber" : Return "IpNumber"
+      Case "HarvestDate" : Return "HarvestDate"
+      Case "Weight" : Return "Weight"
+      Case "LabelProductText" : Return "LabelProductText"
+      Case "BrandCode" : Return "BrandCode"
+      Case "BrandDescription" : Return "BrandDescription"
+      Case "ExternalProductCode" : Return "ExternalProductCode"
+      Case "PackrunCode" : Return "PackrunCode"
+      Case "GraderCode" : Return "GraderCode"
+      Case "GraderDescription" : Return "GraderDescription"
+      Case "HandlingUnitCode" : Return "HandlingUnitCode"
+      Case "HandlingUnitDescription" : Return "HandlingUnitDescription"
+      Case "PackTypeDescription" : Return "PackTypeDescription"
+      Case "PackTypeCode" : Return "PackTypeCode"
+      Case "GrowingRegionCode" : Return "GrowingRegionCode"
+      Case "GrowingRegionDescription" : Return "GrowingRegionDescription"
+      Case "LabelAddressText" : Return "LabelAddressText"
+      Case "PalletId" : Return "PalletID"
+      Case "CustomerProductDescription" : Return "CustomerProductDescription"
+      Case "SupplierModuleCode" : Return "SupplierModuleCode"
+      Case "SupplierModuleDescription" : Return "SupplierModuleDescription"
+      Case "SupplierModuleHPin" : Return "SupplierModuleHPin"
+      Case "PlantingCode" : Return "PlantingCode"
+      Case "PackerLabelAddressText" : Return "PackerLabelAddressText"
+      Case "ProductOfText" : Return "ProductOfText"
+      Case "CustomerProductNumber" : Return "CustomerProductNumber"
+      Case "Hpin" : Return "Hpin"
+      Case "OrderNumber" : Return "OrderNumber"
+      Case "CustomerCode" : Return "CustomerCode"
+      Case "CustomerDescription" : Return "CustomerDescription"
+      Case "MarketerCode" : Return "MarketerCode"
+      Case "MarketerDescription" : Return "MarketerDescription"
+      Case "MarketerAddress" : Return "MarketerAddress"
+      Case "SupplierModuleAddress" : Return "SupplierModuleAddress"
+      Case "HandlingUnitTypeDescription" : Return "HandlingUnitTypeDescription"
+      Case "PoNumber" : Return "PONumber"
+      Case "ExtraText" : Return "ExtraText"
+      Case "LargeText" : Return "LargeText"
+      Case "Grower" : Return "Grower"
+      Case "PackAlias" : Return "PackAlias"
+      Case "GrowerDetail" : Return "GrowerDetail"
+      Case "PropertyNumber" : Return "PropertyNumber"
+      Case "ExportLabelCode" : Return "ExportLabelCode"
+      Case "NzGapNumber" : Return "NzGapNumber"
+      Case "NzGapExpiryDate" : Return "NzGapExpiryDate"
+      Case "InwardsReceiptNumber" : Return "InwardsReceiptNumber"
+      Case "DespatchPoNumber" : Return "DespatchPONumber"
+      Case "DespatchOrderNumber" : Return "DespatchOrderNumber"
+      Case "DespatchFacilityCode" : Return "DespatchFacilityCode"
+      Case "DespatchFacilityDescription" : Return "DespatchFacilityDescription"
+      Case "DespatchLabelAddressText" : Return "DespatchLabelAddressText"
+      Case "DespatchOrderDate" : Return "DespatchOrderDate"
+      Case "DespatchMarketerCode" : Return "DespatchMarketerCode"
+      Case "DespatchMarketerDescription" : Return "DespatchMarketerDescription"
+      Case "DespatchMarketerAddress" : Return "DespatchMarketerAddress"
+      Case "DespatchVendorNumber" : Return "DespatchVendorNumber"
+      Case "JulianPackDate" : Return "JulianPackDate"
+      Case "SupplierCode" : Return "SupplierCode"
+      Case "SupplierDescription" : Return "SupplierDescription"
+      Case "MmCount" : Return "MMCount"
+      ' These two column names contain spaces. Any SQL that puts the returned text in as an
+      ' identifier has to delimit it, for example [Product GS1 No Barcode].
+      Case "ProductGS1NoBarcode" : Return "Product GS1 No Barcode"
+      Case "ProductGS1NoBarcodeReadable" : Return "Product GS1 No Barcode Readable"
+      Case "SupplierHpin" : Return "SupplierHpin"
+      Case "PackWeight" : Return "PackWeight"
+      Case "WeightOrQuantity" : Return "WeightOrQuantity"
+      Case "DespatchDate" : Return "DespatchDate"
+      Case "EstimatedArrivalDate" : Return "EstimatedArrivalDate"
+      Case "PackJobHarvestDate" : Return "PackJobHarvestDate"
+      Case "IcaNumber" : Return "ICANumber"
+      Case "CustomLabelText" : Return "CustomLabelText"
+      Case "GrowingMethodCode" : Return "GrowingMethodCode"
+      Case "GrowingMethodDescription" : Return "GrowingMethodDescription"
+      Case "PackHarvestDate" : Return "PackHarvestDate"
+      Case "AvoPickCode" : Return "AvoPickCode"
+      Case "PalletNumber" : Return "PalletNumber"
+      Case "TempPalletNumber" : Return "TempPalletNumber"
+      Case "OriginalPalletNumber" : Return "OriginalPalletNumber"
+      Case "PackrunQcLot" : Return "PackrunQCLot"
+      Case "PickerCode" : Return "PickerCode"
+      Case "PickerFirstName" : Return "PickerFirstName"
+      Case "PickerLastName" : Return "PickerLastName"
+      Case "PickerPayrollCode" : Return "PickerPayrollCode"
+      Case "ProductColourCode" : Return "ProductColourCode"
+      Case "ProductColourDescription" : Return "ProductColourDescription"
+      Case "PackJobId" : Return "PackJobID"
+      Case "ExternalProductBarCode" : Return "ExternalProductBarCode"
+      Case "SequenceNumber" : Return "SequenceNumber"
+      Case "AvoPackDate" : Return "AvoPackDate"
+      Case "SizeOrCount" : Return "SizeOrCount"
+      Case "PackerCode" : Return "PackerCode"
+      Case "CustomerGroupLabelAddressText" : Return "CustomerGroupLabelAddressText"
+      Case "SeedBatchCode" : Return "SeedBatchCode"
+      Case "SubVarietyCode" : Return "SubVarietyCode"
+      Case "PlantingTableCode" : Return "PlantingTableCode"
+      Case "PackJobMarketCode" : Return "PackJobMarketCode"
+      ' "Packjob" has a lower-case j on both sides, unlike "PackJobMarketCode" above. The property
+      ' and the column both use that spelling, so leave it as it is.
+      Case "PackjobMarketDescription" : Return "PackjobMarketDescription"
+      Case "CertifiedSmutFree" : Return "CertifiedSmutFree"
+      Case "SmutCertNumber" : Return "SMUTCertNumber"
+      Case "PrintingStation" : Return "PrintingStation"
+      Case "GerminationDate" : Return "GerminationDate"
+      Case "SeedBatchPlantingDatePutOut" : Return "SeedBatchPlantingDatePutOut"
+      Case "SeedingDate" : Return "SeedingDate"
+      Case "QuantityPutOut" : Return "QuantityPutOut"
+      Case "QuantitySeeded" : Return "QuantitySeeded"
+      Case "PutOutBy" : Return "PutOutBy"
+      Case "PrintingStationAreaName" : Return "PrintingStationAreaName"
+      Case "PackJobOrderDate" : Return "PackJobOrderDate"
+      Case "PackJobOrderRequiredBy" : Return "PackJobOrderRequiredBy"
+      Case "SeedBatchRoomCode" : Return "SeedBatchRoomCode"
+      Case "SeedBatchRoomDescription" : Return "SeedBatchRoomDescription"
+      Case "SeedBatchPlantingTable" : Return "SeedBatchPlantingTable"
+      ' Unlike PackId and PackJobId, this column keeps "Id" in mixed case, so the mapping returns
+      ' the name unchanged.
+      Case "PackrunId" : Return "PackrunId"
+      Case "ProductionArea" : Return "ProductionArea"
+      Case "OrderlineProductCode" : Return "OrderlineProductCode"
+      Case "OrderlineProductDescription" : Return "OrderlineProductDescription"
+      Case "OrderlineHandlingUnitCode" : Return "OrderlineHandlingUnitCode"
+      Case "OrderlineHandlingUnitDescription" : Return "OrderlineHandlingUnitDescription"
+      Case "OrderlineGradeCode" : Return "OrderlineGradeCode"
+      Case "OrderlineGradeDescription" : Return "OrderlineGradeDescription"
+      Case "OrderlineSizeCode" : Return "OrderlineSizeCode"
+      Case "OrderlineSizeDescription" : Return "OrderlineSizeDescription"
+      Case "OrderlineProduceCode" : Return "OrderlineProduceCode"
+      Case "OrderlineProduceDescription" : Return "OrderlineProduceDescription"
+      Case "OrderlineVarietyCode" : Return "OrderlineVarietyCode"
+      Case "OrderlineVarietyDescription" : Return "OrderlineVarietyDescription"
+      Case "OrderlinePackTypeCode" : Return "OrderlinePackTypeCode"
+      Case "OrderlinePackTypeDescription" : Return "OrderlinePackTypeDescription"
+      Case "OrderlineBrandCode" : Return "OrderlineBrandCode"
+      Case "OrderlineBrandDescription" : Return "OrderlineBrandDescription"
+      Case "OrderlineColourCode" : Return "OrderlineColourCode"
+      Case "OrderlineColourDescription" : Return "OrderlineColourDescription"
+      Case "OrderlineCustomLabelText" : Return "OrderlineCustomLabelText"
+      Case "OrderlineLargeText" : Return "OrderlineLargeText"
+      Case "OrderlineGrowingMethodCode" : Return "OrderlineGrowingMethodCode"
+      Case "OrderlineGrowingMethodDescription" : Return "OrderlineGrowingMethodDescription"
+      Case "OrderlineTce" : Return "OrderlineTCE"
+      Case "OrderlineWeight" : Return "OrderlineWeight"
+      Case "OrderlineCount" : Return "OrderlineCount"
+      Case "OrderlineLabelProductText" : Return "OrderlineLabelProductText"
+
+
+      Case "OrderlineExternalProductCode" : Return "OrderlineExternalProductCode"
+      Case "OrderlineExternalProductBarCode" : Return "OrderlineExternalProductBarCode"
+      Case "OrderlineBestBeforeDays" : Return "OrderlineBestBeforeDays"
+      Case "OrderlineDisplayUntilDays" : Return "OrderlineDisplayUntilDays"
+      Case "OrderlineProductOf" : Return "OrderlineProductOf"
+      Case "FruitLabelCode" : Return "FruitLabelCode"
+      Case "FruitLabelDescription" : Return "FruitLabelDescription"
+      Case "FruitLabelPlu" : Return "FruitLabelPLU"
+      Case "FruitLabelDatabar" : Return "FruitLabelDatabar"
+      Case "ItemBrandCode" : Return "ItemBrandCode"
+      Case "ItemBrandDescription" : Return "ItemBrandDescription"
+      Case "SubVarietyGroupCode" : Return "SubVarietyGroupCode"
+      Case "SubVarietyGroupDescription" : Return "SubVarietyGroupDescription"
+      Case "GtinRawPackrun" : Return "GTINRawPackrun"
+      Case "GtinCodePackrun" : Return "GTINCodePackrun"
+      Case "CountryOfOriginCode" : Return "CountryOfOriginCode"
+      Case "CountryOfOriginDescription" : Return "CountryOfOriginDescription"
+      Case "SeasonCode" : Return "SeasonCode"
+      Case "LidlLotHyphenated" : Return "LIDLLotHyphenated"
+      Case "LidlLot" : Return "LIDLLot"
+      Case "SubVarietyDescription" : Return "SubVarietyDescription"
+      Case "PackrunStartDate" : Return "PackrunStartDate"
+      Case "ExternalLoadNumber" : Return "ExternalLoadNumber"
+      Case "ExternalLoadRef" : Return "ExternalLoadRef"
+
+      ' Any property without a case here cannot be used in a filter, including a property newly
+      ' added to the view. The user gets this exception with the property name rather than a
+      ' failing query. To make a new field filterable, add a case above that returns its column
+      ' name.
+      Case Else : Throw New NotSupportedException("Using the property '" & m.Name & "' in filter expressions is not supported.")
+    End Select
+  End Function
+
+End Class

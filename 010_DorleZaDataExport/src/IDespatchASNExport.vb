@@ -1,0 +1,13 @@
+Option Strict On
+Imports System.IO
+Imports Torvovia.Core
+Imports Torvovia.Interfaces
+
+Public Interface IDespatchASNExport
+    Function ExportASNFile(despatchId As Integer) As IMethodResult
+    ''' <summary>
+    ''' The tuple is stream, file name and content type, the same shape used for mail
+    ''' attachments.
+    ''' </summary>
+    Function CreateASNFile(despatchId As Integer) As Tuple(Of Stream, String, String)
+End Interface

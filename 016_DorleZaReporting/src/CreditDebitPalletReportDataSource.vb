@@ -1,0 +1,2 @@
+Partial Class CreditDebitPalletReportDataSource
+End Class

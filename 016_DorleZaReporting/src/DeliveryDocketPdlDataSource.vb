@@ -1,0 +1,5 @@
+Partial Class DeliveryDocketPdlDataSource
+	Partial Class vw_DeliveryDocketPdlDataTable
+	End Class
+
+End Class

@@ -1,0 +1,2 @@
+Partial Class DespatchDetailsDataSource
+End Class

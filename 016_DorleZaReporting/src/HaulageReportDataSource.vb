@@ -1,0 +1,2 @@
+Partial Class HaulageReportDataSource
+End Class

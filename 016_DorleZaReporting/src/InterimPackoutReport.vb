@@ -1,0 +1,2 @@
+Partial Class InterimPackoutReport 
+End Class

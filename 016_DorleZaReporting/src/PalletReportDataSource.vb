@@ -1,0 +1,2 @@
+Partial Class PalletReportDataSource
+End Class

@@ -1,0 +1,3 @@
+Partial Public Class ProductInventoryReportDataSource
+
+End Class

@@ -1,0 +1,2 @@
+Partial Class RunPackoutReportOverpackDataSource
+End Class

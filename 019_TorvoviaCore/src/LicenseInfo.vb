@@ -1,0 +1,5 @@
+Public Class LicenseInfo
+
+    Public BusinessName As String
+
+End Class

@@ -1,0 +1,6 @@
+''' <summary>
+''' KeyValues identifies the record to delete.
+''' </summary>
+Public Class DeleteRecordShowArguments
+    Public KeyValues As Object
+End Class

@@ -1,0 +1,3 @@
+Public Class FilterArgumentControlTestForm
+
+End Class

@@ -15,6 +15,10 @@ namespace Torvovia.CoolstoreMap.Models {
         /// <summary>
         /// The presized bin
         /// </summary>
-        PresizedBin
+        PresizedBin,
+        /// <summary>
+        /// The empty
+        /// </summary>
+        Empty
     }
 }

@@ -1,0 +1,3 @@
+/* MODULE: CoreDatabase */
+GO
+--v6.617

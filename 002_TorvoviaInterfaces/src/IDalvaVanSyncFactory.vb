@@ -84,4 +84,9 @@ Public Interface IDalvaVanSyncFactory
     ''' <remarks></remarks>
     Sub ClearData(ByVal dataSyncIndex As Integer)
 
+    ''' <summary>
+    ''' The sync objects of dataSyncIndex.
+    ''' </summary>
+    Function GetDataSyncObjects(ByVal dataSyncIndex As Integer) As List(Of IDalvaVanSyncObject)
+
 End Interface

@@ -5,7 +5,7 @@ Imports System.Data.Common
 ''' Identifies one syncable table by DataSyncTableName. DataSyncMethod is read-only, while
 ''' DataSyncCreatedDateTime is writable.
 ''' </summary>
-Public Interface IDalvaVanSyncObject
+Public Interface IRadHasDataSync
 
     ReadOnly Property DataSyncMethod() As Constants.DataSyncMethod
     Property DataSyncCreatedDateTime() As DateTime
@@ -26,10 +26,12 @@ Public Interface IDalvaVanSyncObject
     Function SyncDataTable(ByVal db As DbConnection, ByVal datSet As DataSet) As IMethodResult
     Function GetHashValueForDataSync() As String
 
-    ''' <summary>
-    ''' Deleting all the data in the table that this object represents.
-    ''' </summary>
-    ''' <remarks></remarks>
-    Sub ClearData()
+End Interface
+
+''' <summary>
+''' A data object whose table takes part in data sync; ClearData comes from IDataObject.
+''' </summary>
+Public Interface IDalvaVanSyncObject
+    Inherits IDataObject, IRadHasDataSync
 
 End Interface

@@ -90,4 +90,34 @@ Public Interface IDapperBusinessObject
 
   Function GetAssemblyQualifiedNameOfModel() As String
 
+  Sub SetDbTransaction(ByVal dbTrans As DbTransaction)
+
+  Property UsesDeletedDate As Boolean
+  Property EnforceDelete As Boolean
+  Property SkipDbUniquenessCheck As Boolean
+  Property BroadcastEvents As Boolean
+  Property CacheOldModel As Boolean
+  Property DefaultCommandTimeout As Integer?
+  ReadOnly Property ConcurrencyErrorMessage As String
+
+  ReadOnly Property IsNew As Boolean
+  Function HasChanges() As Boolean
+  Function IsTimeStampCurrent() As Boolean
+
+  Function PopulatePropertiesFromDataRow(ByVal row As DataRow) As IMethodResult
+  Function UpdateItem(ByVal item As IDapperEntityModel) As Integer
+
+  Function RecordCount(ByVal args As IDapperFilterArguments) As Integer
+  Function RecordExists(ByVal id As Object) As Boolean
+  Function RecordExists(ByVal args As IDapperFilterArguments) As Boolean
+
+  Function DeleteRecordOk(ByVal id As Object, ByVal ignoreWarnings As Boolean) As IMethodResult
+  Function DeleteRecord(ByVal id As Object, ByVal ignoreWarnings As Boolean) As IMethodResult
+  Function DeleteRecordsByIds(ByVal ids As Object(), ByVal ignoreWarnings As Boolean) As IMethodResult
+  Function DeleteChildren(ByVal id As Object) As IMethodResult
+  Function ReActivateRecord(ByVal id As Object) As IMethodResult
+  Function ReActivateChildren(ByVal id As Object, ByVal deletedDate As Date) As IMethodResult
+
+  Sub Broadcast(ByVal eAction As IObjectEvents.zalbeRexAction, ByVal values As Object)
+
 End Interface

@@ -16,5 +16,10 @@ Public Interface IDapperEntityModel
   Function GetPrimaryKeyFieldName() As String
   Function IsNew() As Boolean
 
+  ''' <summary>
+  ''' The model's properties by name.
+  ''' </summary>
+  Function AsDictionary() As Dictionary(Of String, Object)
+
 
 End Interface

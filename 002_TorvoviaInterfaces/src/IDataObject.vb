@@ -7,14 +7,19 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 ''' which report through IMethodResult.
 ''' </summary>
 Public Interface IDataObject
+  Inherits IRadAuditableBusinessObject, IDataTableHolderBusinessClass, IRadConcurTimeStamp
 
 #Region "Properties"
 
   Property ClassNameAsWords As String
   Function CreateInstanceOfFilterArguments() As IFilterArguments
-  ReadOnly Property IsNew() As Boolean
+  Shadows ReadOnly Property IsNew() As Boolean
 
   ReadOnly Property SysArgs As ISystemArguments
+
+  Sub SetSysArgs(ByVal sysArgs As ISystemArguments, ByVal transaction As System.Data.Common.DbTransaction)
+
+  ReadOnly Property DbTransaction As System.Data.Common.DbTransaction
 
   ''' <summary>
   ''' Used to specified a DB transaction so that multiple chained objects can be updated in a single transaction
@@ -42,8 +47,16 @@ Public Interface IDataObject
   Function FetchListForComboControl(ByVal filterArgs As IFilterArguments) As DataTable
 
 
-  Function ListAsDataTable() As DataTable
-  Function ListAsDataTable(filterArgs As IFilterArguments) As DataTable
+  ''' <summary>
+  ''' The filtered overload comes from IDataTableHolderBusinessClass.
+  ''' </summary>
+  Overloads Function ListAsDataTable() As DataTable
+
+  Function FetchListForGrid(ByVal filterArgs As IFilterArguments) As Object
+  Function FetchListForGrid(ByVal filterArgs As IFilterArguments, ByVal orderBySQL As String) As Object
+
+  Function FetchListWithProperties(ByVal filterArgs As IFilterArguments) As Object
+  Function FetchListWithProperties(ByVal filterArgs As IFilterArguments, ByVal propertyList As IEnumerable(Of String)) As Object
 
   ''' <summary>
   ''' fetchName selects which DataSet to build. The accepted names are defined by each implementer.
@@ -59,6 +72,14 @@ Public Interface IDataObject
   Function OpenRecord(ByVal value As Object) As IMethodResult
 
   Function OpenRecordByFilterArguments(filterArgs As IFilterArguments) As IMethodResult
+
+  Function OpenRecordByCommand(ByVal dbCommand As System.Data.Common.DbCommand) As IMethodResult
+
+  Sub OpenRecordByDataReaderRow(ByVal drReader As System.Data.Common.DbDataReader)
+
+  Function OpenRecordWithProperties(ByVal filterArgs As IFilterArguments, ByVal propertyList As IEnumerable(Of String)) As IMethodResult
+
+  Function GetOpenRecordSelect() As String
 #End Region
 
   ''' <summary>
@@ -95,7 +116,8 @@ Public Interface IDataObject
 
   Sub ReActivateRecord(ByVal value As Object)
 
-  Function ValidateRecord() As List(Of IValidateRecordResult)
+  Sub ReActivateChildRecords(ByVal value As Object)
+  Sub ReActivateChildRecords(ByVal value As Object, ByVal deletedDate As Date)
 
   ''' <summary>
   ''' Gives a single Boolean, while ValidateRecord returns the individual results.
@@ -110,24 +132,12 @@ Public Interface IDataObject
   ''' <returns></returns>
   ''' <remarks></remarks>
   Function IsTimeStampCurrent() As Boolean
+  Function IsTimeStampCurrent(ByVal filterArgs As IFilterArguments) As Boolean
 
 
   Function SaveRecord() As IMethodResult
   Function SaveRecord(ByVal broadCastEvents As Boolean) As IMethodResult
 
-  ''' <summary>
-  ''' Updates the data of a checked list control (for GenericUI screen enhancement)
-  ''' </summary>
-  ''' <param name="parentObjectTypeName">The (child) object type name is the get of the IDataObject containing the checked list control</param>
-  ''' <param name="datObject">The object that defines the data (in the above mentioned checked list control)</param>
-  Function SaveCheckedListData(ByVal datObject As IDataObject,
-                                    parentObjectTypeName As String,
-                                    ByVal parentId As Object,
-                                    ByVal checkedValues() As Object,
-                                    ByVal uncheckedValues() As Object,
-                                    ByVal optionalArgument As Object) As IMethodResult
-
-  ReadOnly Property ObjectHasBeenUpdated() As Boolean
 
 #Region "DeleteRecordOK - Group"
   Function DeleteRecordOK(ByVal value As Object) As IMethodResult
@@ -207,8 +217,52 @@ Public Interface IDataObject
   ''' Only implemented for IDataObjects used for replication 
   ''' Returned values from SQL Server
   ''' </summary>
-  Property ConcurTimeStamp() As Byte()
+  Shadows Property ConcurTimeStamp() As Byte()
 
+  ReadOnly Property PrimaryKeyFieldName As String
+  ReadOnly Property PrimaryKeyFieldNames As String()
+  Function HasMultiplePrimaryKeys() As Boolean
+
+  Property DeletedDateFieldName As String
+
+  ''' <summary>
+  ''' For a business object whose table extends another table (the inherited table).
+  ''' </summary>
+  ReadOnly Property IsInheritedBusinessObject As Boolean
+  ReadOnly Property InheritedTableName As String
+  Function GetTableNameAsInnerJoin() As String
+  Function GetTableNameFromFieldName(ByVal fieldName As String) As String
+
+#End Region
+
+#Region "Data table and field mapping"
+
+  Sub DataTableInit()
+  Function DataTable() As DataTable
+  Function DataRow() As DataRow
+
+  ReadOnly Property DataRowMap As Collection
+  Sub DataRowMapReset()
+  Sub DataRowMapAdd(ByVal classFieldName As String, ByVal dataRowFieldName As String)
+  Function GetDataRowMapFieldName(ByVal businessClassFieldName As String) As String
+  Function GetMappedFieldNames(ByVal dataFieldNames() As String) As String()
+  Sub DataRowCopyValuesExceptPrimaryKey(ByVal dataRow As DataRow, ByVal dataRowPrimaryKeyFieldName As String, ByVal fieldNames As String())
+
+  Function GetListOfChangedFields() As List(Of String)
+  Function GetNonUpdateableColumns() As String()
+
+  Function ValueAlreadyExists(ByVal fieldName As String, ByVal value As Object, ByVal excludeKeyValue As Object) As Boolean
+
+  Function LateLoadBusinessObject(Of T As IDataObject)(ByVal oID As Object) As T
+
+  Sub Broadcast(ByVal eAction As IObjectEvents.zalbeRexAction, ByVal values As Object)
+
+  Function DeleteChildRequest(ByVal id As Object, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As IMethodResult
+
+  ''' <summary>
+  ''' Deletes all the data in the table that this object represents.
+  ''' </summary>
+  Sub ClearData()
 
 #End Region
 

@@ -5,6 +5,7 @@ Imports System.Data
 ''' Holds the static and dynamic filter lists, plus an optional text argument sent with a fetch.
 ''' </summary>
 Public Interface IFilterArguments
+  Inherits ISupportsDynamicUpdate
 
   ''' <summary>
   ''' Removes all records in the FilterParameters collection
@@ -64,5 +65,24 @@ Public Interface IFilterArguments
   Sub DeserializeDynamicParameters(dsData As DataSet)
   Sub DeserializeFilterParameters(dsData As DataSet)
   Sub DeserializeCustomOption(dsData As DataSet)
+
+  Function GetFilterValue(Of T)(ByVal fieldName As String, ByVal ifNull As T) As T
+  Function GetFilterValues(ByVal fieldName As String) As List(Of Object)
+  Function GetFilterFromValue(Of T)(ByVal fieldName As String, ByVal ifNull As T) As T
+  Function GetFilterToValue(Of T)(ByVal fieldName As String, ByVal ifNull As T) As T
+
+  Function GetCustomFilterValue(Of T)(ByVal parameterName As String, ByVal ifNull As T) As T
+  Sub SetCustomFilter(ByVal parameterName As String, ByVal value As Object)
+  Sub SetCustomFilter(ByVal parameterName As String, ByVal value As Object, ByVal description As String)
+
+  Function HasDynamicParameter(ByVal fieldName As String) As Boolean
+  Function HasDynamicParameter(ByVal tableName As String, ByVal fieldName As String) As Boolean
+
+  ReadOnly Property CriteriaOptions As Dictionary(Of String, Object)
+  Function GetCriteriaOptionValue(ByVal key As String) As Object
+  Function GetCriteriaOptionValue(Of T)(ByVal key As String, ByVal ifNull As T) As T
+  Sub SetCriteriaOption(ByVal key As String, ByVal value As Object)
+
+  Function SaveToXML() As String
 
 End Interface

@@ -42,4 +42,6 @@ Public Interface IMethodResult
 
   Function ToValidationString(Optional delim As String = vbNewLine) As String
 
+  Function ToString() As String
+
 End Interface

@@ -16,6 +16,12 @@ Public Interface IObjectWalker
   End Enum
 
   Sub Init(ByVal sysArgs As ISystemArguments)
+  Sub Init(ByVal sysArgs As ISystemArguments, ByVal translator As IObjectWalkerTranslator)
+
+  ReadOnly Property IsInitilized As Boolean
+
+  Function CreateTranslator() As IObjectWalkerTranslator
+  Function CreateTranslator(ByVal translationId As Integer) As IObjectWalkerTranslator
 
   ReadOnly Property Translator As IObjectWalkerTranslator
   ReadOnly Property SecurityManager As IObjectWalkerSecurityManager
@@ -38,9 +44,17 @@ Public Interface IObjectWalker
 
   Sub Walk(ByVal uiObject As Object, inheritingName As String)
 
+  Sub WalkNode(ByVal rootObject As Object, ByVal uiObject As Object, ByRef inheritingName As String)
+  Sub WalkChildren(ByVal uiObject As Object, ByVal childControlsProperty As String, ByVal inheritingName As String)
+  Sub WalkChildNodes(ByVal uiObject As Object, ByVal childControlsProperty As String, ByVal rootObject As Object, ByVal inheritingName As String)
+
+  Function FindControl(ByVal uiObject As Object, ByVal objSecurityNode As IObjectSecurityNode, ByVal userControlName As String) As Object
+
   Sub RefreshCache()
 
   Function GetCache() As Object
+  Sub LoadCacheFromFile(ByVal fileName As String)
+  Sub SaveInMemoryCacheToFile(ByVal fileName As String)
 
 
   Property TraceWriteOn As Boolean

@@ -34,7 +34,8 @@ Public Interface IRadAudit
 
 
     ''' <summary>
-    ''' Members after Undefined take implicit values 1 to 9 (Added = 1, FailedLogin = 9).
+    ''' Members after Undefined take implicit values 1 to 11 (Added = 1, FailedLogin = 9,
+    ''' BulkDeactivate = 11); the names after BulkDeactivate repeat earlier values.
     ''' Inserting a member anywhere but the end renumbers every member after it.
     ''' </summary>
     Enum AuditAction
@@ -48,6 +49,17 @@ Public Interface IRadAudit
         UnhandledError
         Custom
         FailedLogin
+        Deactivate
+        BulkDeactivate
+        Create = Added
+        Add = Added
+        Update = Modified
+        ModifyRecord = Modified
+        Delete = Removed
+        Remove = Removed
+        ActionAppUserLogin = Logon
+        ActionAppUserLogoff = LogonOff
+        ActionAppUserLoginFail = FailedLogin
     End Enum
 
 End Interface

@@ -13,4 +13,10 @@ Public Interface IRenreLorSchedule
     Function ProcessSendTo(ByVal deliveryArgs As IRadDeliveryArguments) As Boolean
     ReadOnly Property ScheduleFactory() As IRadScheduleFactory
 
+    ''' <summary>
+    ''' Runs every scheduled process that is due.
+    ''' </summary>
+    Sub RunScheduledProcesses()
+    Function RunScheduledProcess(ByVal scheduleProcessId As Integer, ByVal broadcastEvents As Boolean) As IMethodResult
+
 End Interface

@@ -26,6 +26,7 @@ Public Interface ISeltaRenApplication
     ReadOnly Property ComputerRegistry() As IRadComputerRegistry
 
     Property DatabaseVersion() As String
+    Property CoreDatabaseVersion() As String
     ReadOnly Property AutoDbUpdate() As Boolean
     ReadOnly Property ProductVersion() As String
     Property CompanyLogo() As Image

@@ -16,5 +16,10 @@ Public Interface ISupportsDynamicUpdate
     ''' </summary>
     Sub SetDateRange(ByVal tableOrViewName As String, ByVal fieldName As String, ByVal fromDate As DateTime, ByVal toDate As DateTime)
 
+    ''' <summary>
+    ''' A date filter on a dynamic range (parameterTypeID), worked out when the filter is used.
+    ''' </summary>
+    Sub SetDynamicFilter(ByVal tableName As String, ByVal fieldName As String, ByVal dataType As System.Data.DbType, ByVal parameterTypeID As String, ByVal description As String)
+
 
 End Interface

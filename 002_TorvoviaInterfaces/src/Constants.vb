@@ -97,6 +97,13 @@ Public Class Constants
     AnySelection = selectAny
     AddAnyItem = selectAny
     AllNonCreator = selectAny
+    addItemLast = selectAny
+    AddToEndOfList = selectAny
+    AfterFirstItem = selectAny
+    First = selectAny
+    Second = selectAny
+    Top = selectAny
+    Yes = selectAny
     ''' <summary>"&lt; Select &gt;"</summary>
     selectItem = 2
     PleaseSelect = selectItem
@@ -107,6 +114,10 @@ Public Class Constants
     SelectIndex = selectItem
     SelectItemString = selectItem
     SelectDefaultItem = selectItem
+    eFirstBestReal = selectItem
+    indexAddItem = selectItem
+    Insert = selectItem
+    kAddItemAtIndexZero = selectItem
     ''' <summary>"&lt; None &gt;"</summary>
     selectNone = 3
     NoneSelect = selectNone
@@ -117,8 +128,11 @@ Public Class Constants
     ShowNone = selectNone
     IncludeNone = selectNone
     NoneItemString = selectNone
+    AddItemIndex = selectNone
+    FHString = selectNone
     ''' <summary>"&lt; New &gt;"</summary>
     selectNew = 4
+    rowadded = selectNew
     ''' <summary>" - "</summary>
     SpaceHyphenSpace = 5
     SHOW = SpaceHyphenSpace
@@ -128,11 +142,12 @@ Public Class Constants
     BlankRow = Blank
     WithBlank = Blank
     addItemBlank = Blank
-    addBlank = Blank
+    AddBlank = Blank
     ShowBlank = Blank
     AfterEmpty = Blank
     AddEmptyItemToListAtIndexOne = Blank
     AddNullRecordToListAtIndexOne = Blank
+    LastBlank = Blank
     ''' <summary>An item with the name only.</summary>
     NameOnly = 7
   End Enum
@@ -177,15 +192,18 @@ Public Class Constants
   Enum DeliveryMethodIndex
     Email = 1
     SendTo_Email = Email
+    EmailToRecipient = Email
     FileSystem = 2
     SendTo_FilePath = FileSystem
     FileShare = FileSystem
     WindowsShare = FileSystem
     CopyToFileShare = FileSystem
+    Path = FileSystem
     FTP = 3
     SendTo_FTP = FTP
     FTPTransfer = FTP
     FTP_SFTP = FTP
+    winsharefile = FTP
   End Enum
 
   Enum DeliveryFormatIndex
@@ -258,6 +276,14 @@ Public Class Constants
     Display_Date = dateAndHrMin
     dateHrMinSec = 2
     DateAndTime_ShortWithSecondsAndSpace = dateHrMinSec
+  End Enum
+
+  ''' <summary>
+  ''' The "Any" choice of a yes/no/any list: the same number as Torvovia.Core.Data.YesNoAnyState.Any,
+  ''' which the criteria controls compare it with.
+  ''' </summary>
+  Enum triStateSelection
+    anystate = 2
   End Enum
 
 #End Region

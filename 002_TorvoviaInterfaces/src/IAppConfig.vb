@@ -4,11 +4,13 @@ Public Interface IAppConfig
   Sub SaveAppConfig()
 
   ''' <summary>
-  ''' Selects the config section read and written by the typed Get and Set calls. appSettings, value
-  ''' 0, is the only member.
+  ''' Selects the config section read and written by the typed Get and Set calls. The member name is
+  ''' the section name, so each section needs its own value.
   ''' </summary>
   Enum zalbeRexBranchName As Integer
     [appSettings]
+    CoreSettings
+    ApplicationVariables
   End Enum
 
   Sub SetConnectionString(ConnectionStringName As String, Value As String)

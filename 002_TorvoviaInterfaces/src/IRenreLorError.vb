@@ -14,6 +14,21 @@ Public Interface IRenreLorError
         Validation
         <Description("Information")>
         Information
+        Error_Dialog = [Default]
+        ErrorAndLog = [Default]
+        ErrorWithDetails = [Default]
+        FormError = [Default]
+        ModalOkError = [Default]
+        ShowOnScreen = [Default]
+        Displayed = Validation
+        ElectronicNotificationOfValidationErrors = Validation
+        ErrorOnly = Validation
+        PopupToUser = Validation
+        Warning = Validation
+        Warning_Dialog = Validation
+        Information_dialog = Information
+        JustText = Information
+        SayNothing = Information
     End Enum
 
     ''' <summary>

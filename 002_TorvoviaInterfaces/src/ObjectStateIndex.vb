@@ -7,4 +7,12 @@ Public Enum ObjectStateIndex
     Added = 2
     Modified = 3
     NotModified = 4
+    [New] = Added
+    Create = Added
+    Insert = Added
+    Update = Modified
+    Updated = Modified
+    Clean = NotModified
+    ReadOnlyReference = NotModified
+    Unchanged = NotModified
 End Enum

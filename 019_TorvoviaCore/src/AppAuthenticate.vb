@@ -7,13 +7,20 @@ Imports System.Data
 Imports System.Data.Common
 Imports System.Data.SqlClient
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
-Imports Torvovia.Interfaces.IObjectEvents
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
+Imports zalbeRexAction = Torvovia.Interfaces.IObjectEvents.zalbeRexAction
 Imports Torvovia.Core.WelteLix
 
 
 Partial Public Class AppAuthenticate
   Inherits Torvovia.Core.WelteLix.BaseBusinessClass
+#Region "Class Constants"
+  Public Const TABLE_NAME As String = "[Core].[AppAuthenticate]"
+  Public Const PRIMARY_KEY_FIELDNAME As String = "AppAuthenticateId"
+  Public Const DISPLAY_FIELDNAME As String = "ExeName"
+  Private Const LIST_SQL As String = "SELECT AppAuthenticateId, ExeName AS [Exe Name], CommandLineSecret AS [Command Line Secret] FROM [Core].[AppAuthenticate]"
+  Private Const LIST_SQL_ORDER_BY As String = " ORDER BY ExeName"
+#End Region
 
   Public Overrides Function CreateInstanceOfFilterArguments() As Torvovia.Interfaces.IFilterArguments
     Return New FilterArguments
@@ -491,8 +498,8 @@ Partial Public Class AppAuthenticate
         Throw New SystemException("filterArgs.OptionalStringArgument not supported.")
     End Select
 
-    Dim whereSql As String = BaseBusinessClass.CreateWhereFromArrayList(filterArgs)
-    Using command As DbCommand = BaseBusinessClass.CreateCommand(SysArgs, mDbTransaction, filterArgs, sql, whereSql, orderBy, additionalJoin)
+    Dim whereSql As String = WelteLix.BaseBusinessClass.CreateWhereFromArrayList(filterArgs)
+    Using command As DbCommand = WelteLix.BaseBusinessClass.CreateCommand(SysArgs, mDbTransaction, filterArgs, sql, whereSql, orderBy, additionalJoin)
       Return Data.ExecuteDataTable(SysArgs, mDbTransaction, command)
     End Using
   End Function
@@ -524,7 +531,7 @@ Partial Public Class AppAuthenticate
       Case Else
         Throw New SystemException("filterArgs.OptionalStringArgument not supported.")
     End Select
-    Dim whereSql As String = BaseBusinessClass.CreateWhereFromArrayList(filterArgs)
+    Dim whereSql As String = WelteLix.BaseBusinessClass.CreateWhereFromArrayList(filterArgs)
     Return FetchListForComboControl(filterArgs, sql, whereSql, orderBy, additionalJoin)
   End Function
 
@@ -543,7 +550,7 @@ Partial Public Class AppAuthenticate
     Dim sqlSelectStatement As String
     Dim selectCommand As DbCommand
 
-    filter = BaseBusinessClass.CreateWhereFromArrayList(filterArgs)
+    filter = WelteLix.BaseBusinessClass.CreateWhereFromArrayList(filterArgs)
     ' The filter text is appended directly after the table name, so it must be empty or begin with
     ' its own WHERE clause.
     sqlSelectStatement = String.Format("SELECT * FROM {0}{1}", TABLE_NAME, filter)
@@ -609,7 +616,7 @@ Partial Public Class AppAuthenticate
     Return Me.GetType.Name
   End Function
 
-  Public Sub New(ByVal sysArgs As Torvovia.Interfaces.ISystemArguments, ByRef dbTrans As DbTransaction)
+  Public Sub New(ByVal sysArgs As Torvovia.Interfaces.ISystemArguments, Optional ByRef dbTrans As DbTransaction = Nothing)
     MyBase.New(sysArgs, dbTrans)
 
   End Sub

@@ -21,7 +21,7 @@ Public Class AppConfig
     End Sub
     Private _encryptConnectionString As Boolean = False
 
-    Public Sub ReadAppConfig()
+    Public Sub ReadAppConfig() Implements IAppConfig.ReadAppConfig
         Dim ConfigInfoAssembly As Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim ConfigInfo As New IO.FileInfo(mszAppConfigPath)
         If Not ConfigInfo.Exists Then
@@ -32,7 +32,7 @@ Public Class AppConfig
 
     End Sub
 
-    Public Sub SaveAppConfig()
+    Public Sub SaveAppConfig() Implements IAppConfig.SaveAppConfig
         Dim ConfigInfoAssembly As Assembly = System.Reflection.Assembly.GetExecutingAssembly()
         Dim ConfigInfo As New IO.FileInfo(mszAppConfigPath)
         ' Only overwrites an existing file. A missing file throws rather than being created.

@@ -14,6 +14,22 @@ Imports System.Threading
 <DataContract>
 Partial Public Class AppLog
   Inherits BaseBusinessClass
+    Private mAppUser As AppUser
+#Region "Class Constants"
+  Public Const LOGTYPE_MAX_LENGHT As Integer = 50
+  Public Const LOGKEY_MAX_LENGTH As Integer = 255
+  Private Const SQL_DeleteLog As String = "DELETE FROM [Core].[AppLog] WHERE CreatedDateTime < @OlderThanDate"
+  Private Const SQL_GetAppLogAnalyseDataTable As String = "SELECT [Core].[AppLog].AppLogType, [Core].[AppLog].AppLogKey, [Core].[AppUser].AppUserName, [Core].[AppLog].CreatedDateTime, [Core].[AppLog].ExecutionTimeSeconds, [Core].[AppLog].IsFlagged FROM [Core].[AppLog] LEFT OUTER JOIN [Core].[AppUser] ON [Core].[AppLog].AppUserID = [Core].[AppUser].AppUserId"
+  ''' <summary>
+  ''' Message id sent through ObjectEvents after the next successful save; 0 sends nothing.
+  ''' </summary>
+  Public Property SendMessageId As Long
+  Public Shared ReadOnly Property ClassNameToText As String = "App Log"
+  Public Const TABLE_NAME As String = "[Core].[AppLog]"
+  Public Const DISPLAY_FIELDNAME As String = "AppLogKey"
+  Private Const LIST_SQL As String = "SELECT AppLogID, AppLogType AS [App Log Type], AppLogKey AS [App Log Key], AppLogMessage AS [App Log Message], ExecutionTimeSeconds AS [Execution Time Seconds], IsFlagged AS [Is Flagged], AppUserID AS [App User ID] FROM [Core].[AppLog]"
+  Private Const LIST_SQL_ORDER_BY As String = " ORDER BY AppLogKey"
+#End Region
 
   Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
     Return New AppLog.FilterArguments
@@ -136,11 +152,11 @@ Partial Public Class AppLog
     '  AppUserID Property
     '-------------------------------------------------
     <RadListFilter(True, 0)>
-    Public Property AppUserID(Optional arithOperator As String = "=") As [Integer]
+    Public Property AppUserID(Optional arithOperator As String = "=") As Integer
       Get
         Return GetFilterValue(TABLE_NAME, "AppUserID", 0)
       End Get
-      Set(value As [Integer])
+      Set(value As Integer)
         SetFilter(TABLE_NAME, "AppUserID", DbType.Int32, value, arithOperator)
       End Set
     End Property
@@ -160,6 +176,13 @@ Partial Public Class AppLog
 
 #Region "FieldNames Class"
   Public Class FieldNames
+      Public Const AppLogMessage As String = "AppLogMessage"
+      Public Const AppLogType As String = "AppLogType"
+      Public Const AppUserID As String = "AppUserID"
+      Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+      Public Const CreatedDateTime As String = "CreatedDateTime"
+      Public Const ExecutionTimeSeconds As String = "ExecutionTimeSeconds"
+      Public Const IsFlagged As String = "IsFlagged"
     Public Shared Function ToArray() As String()
       Return {"AppLogID", AppLogType, CreatedDateTime, ConcurTimeStamp, "AppLogKey", AppLogMessage, ExecutionTimeSeconds, IsFlagged,
               AppUserID}
@@ -397,11 +420,11 @@ Partial Public Class AppLog
   <DataAnnotations.UIHint("DDLAppUsers")>
   <Required(ErrorMessage:="App User is required")>
   <RadListFilter(True, 0)>
-  Public Property AppUserID() As [Integer]
+  Public Property AppUserID() As Integer
     Get
       Return CInt(mDataRow("AppUserID"))
     End Get
-    Set(value As [Integer])
+    Set(value As Integer)
       mDataRow("AppUserID") = value
     End Set
   End Property
@@ -537,7 +560,7 @@ Partial Public Class AppLog
 #End Region
 
   Public Function GetIdByCode(value As String) As Integer
-    Return GetIdByCode(Of Integer)(value)
+    Return MyBase.GetIdByCode(Of Integer)(value)
   End Function
 
 #Region " Get FieldNames Function "
@@ -638,9 +661,9 @@ Partial Public Class AppLog
         result = New MethodResult
         If mSysArgs.DalvaVanProvider.SaveRecordData(DirectCast(Me, IDataObject), result.ErrorMessage) Then
           If broadCastEvents Then Broadcast(action, Me.ID)
-          result.Result = MethodResult.MethodResultStatus.Success
+          result.Result = IMethodResult.MethodResultStatus.Success
         Else
-          result.Result = MethodResult.MethodResultStatus.UnexpectedError
+          result.Result = IMethodResult.MethodResultStatus.UnexpectedError
         End If
         Return result
     End Select
@@ -698,7 +721,7 @@ Partial Public Class AppLog
         ' this row.
         OldId = ID
         mbIsNew = False
-        result.Result = MethodResult.MethodResultStatus.Success
+        result.Result = IMethodResult.MethodResultStatus.Success
 
       End With
     Catch ex As Exception
@@ -920,9 +943,9 @@ Partial Public Class AppLog
         Dim result As IMethodResult = New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(DirectCast(Me, IDataObject), value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
           If broadCastEvents Then Broadcast(action, Me.ID)
-          result.Result = MethodResult.MethodResultStatus.Success
+          result.Result = IMethodResult.MethodResultStatus.Success
         Else
-          result.Result = MethodResult.MethodResultStatus.UnexpectedError
+          result.Result = IMethodResult.MethodResultStatus.UnexpectedError
         End If
         Return result
     End Select
@@ -979,9 +1002,9 @@ Partial Public Class AppLog
     Select Case mSysArgs.ClientType
       Case ISystemArguments.ClientTypeIndex.Application, ISystemArguments.ClientTypeIndex.ApplicationWebservice
         If mSysArgs.DalvaVanProvider.DeleteRecordOK(DirectCast(Me, IDataObject), value, result.ErrorMessage, result.WarningMessage, ignoreWarnings) Then
-          result.Result = MethodResult.MethodResultStatus.Success
+          result.Result = IMethodResult.MethodResultStatus.Success
         Else
-          result.Result = MethodResult.MethodResultStatus.ValidationError
+          result.Result = IMethodResult.MethodResultStatus.ValidationError
         End If
         Return result
     End Select
@@ -997,7 +1020,7 @@ Partial Public Class AppLog
       Return result
     End If
 
-    result.Result = MethodResult.MethodResultStatus.Success
+    result.Result = IMethodResult.MethodResultStatus.Success
     Return result
 
   End Function
@@ -1055,7 +1078,7 @@ Partial Public Class AppLog
 
   End Function
 
-  Public Function DeleteRecordsByAppUserID(value As [Integer], bBroadCastEvents As Boolean, bIgnoreWarnings As Boolean) As IMethodResult
+  Public Function DeleteRecordsByAppUserID(value As Integer, bBroadCastEvents As Boolean, bIgnoreWarnings As Boolean) As IMethodResult
 
     Dim f As New FilterArguments
 
@@ -1384,7 +1407,7 @@ Partial Public Class AppLog
   End Function
 
 
-  Public Function AppLogsByAppUserID(Value As [Integer]) As IQueryable(Of AppLog)
+  Public Function AppLogsByAppUserID(Value As Integer) As IQueryable(Of AppLog)
 
     Dim f As New FilterArguments
 
@@ -1396,7 +1419,7 @@ Partial Public Class AppLog
 
   End Function
 
-  Public Function ListAsDataTableByAppUserID(value As [Integer]) As DataTable
+  Public Function ListAsDataTableByAppUserID(value As Integer) As DataTable
 
     Dim f As New FilterArguments
 
@@ -1408,7 +1431,7 @@ Partial Public Class AppLog
 
   End Function
 
-  Public Function ListAsAppLogsByAppUserID(value As [Integer]) As List(Of AppLog)
+  Public Function ListAsAppLogsByAppUserID(value As Integer) As List(Of AppLog)
 
     Dim f As New FilterArguments
 
@@ -1421,7 +1444,7 @@ Partial Public Class AppLog
   End Function
 
 
-  Public Function FetchListForComboControlByAppUserID(value As [Integer]) As DataTable
+  Public Function FetchListForComboControlByAppUserID(value As Integer) As DataTable
 
     Dim f As New FilterArguments
 
@@ -1433,7 +1456,7 @@ Partial Public Class AppLog
 
   End Function
 
-  Public Function RecordCountByIsFlagged(value As [Boolean]) As [Integer]
+  Public Function RecordCountByIsFlagged(value As [Boolean]) As Integer
 
     Dim f As New FilterArguments
 
@@ -1445,7 +1468,7 @@ Partial Public Class AppLog
 
   End Function
 
-  Public Function RecordCountByAppUserID(value As [Integer]) As [Integer]
+  Public Function RecordCountByAppUserID(value As Integer) As Integer
 
     Dim f As New FilterArguments
 

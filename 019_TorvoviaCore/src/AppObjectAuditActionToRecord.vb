@@ -7,6 +7,15 @@ Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatu
 
 <DataContractAttribute()> Partial Public Class AppObjectAuditActionToRecord
     Inherits BaseBusinessClass
+    Private mAuditAction As AuditAction
+#Region "Class Constants"
+    Public Const SCHEMA_NAME As String = "Core"
+    Public Const ClassNameToText As String = "App Object Audit Action To Record"
+    Public Const TABLE_NAME As String = "[Core].[AppObjectAuditActionToRecord]"
+    Public Const DISPLAY_FIELDNAME As String = "AppObjectName"
+    Private Const LIST_SQL As String = "SELECT AppObjectAuditActionToRecordId, AppObjectName AS [App Object Name], AuditActionId AS [Audit Action Id] FROM [Core].[AppObjectAuditActionToRecord]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY AppObjectName"
+#End Region
 
     ''' <summary>
     ''' Used by the Concur Exception handler to report on the Field in Error. 

@@ -27,6 +27,28 @@ Imports Torvovia.Core.CoreApplication
 Public Class AppRegistry
     Inherits BaseBusinessClass
     Implements IRadAppRegistry
+#Region "Class Constants"
+    Public Const SECTION_LDAP As String = "LDAP"
+    Public Const ClassNameToText As String = "App Registry"
+    Public Const TABLE_NAME As String = "[Core].[AppRegistry]"
+    Public Const DISPLAY_FIELDNAME As String = "AppRegistryBranchName"
+    Private Const LIST_SQL As String = "SELECT AppRegistryID, AppRegistryBranchName AS [App Registry Branch Name], KeyName AS [Key Name], KeyValue AS [Key Value], XMLValue AS [XML Value], AppImage AS [App Image] FROM [Core].[AppRegistry]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY AppRegistryBranchName"
+#End Region
+#Region "Service Provider Enums"
+    ''' <summary>
+    ''' Address resolver chosen in ServiceProviders; stored as its integer value.
+    ''' </summary>
+    Public Enum AddressResolverProviderIndex
+        RoadMap_Unknown = 0
+    End Enum
+    ''' <summary>
+    ''' Map provider chosen in ServiceProviders; stored as its integer value.
+    ''' </summary>
+    Public Enum MapProviderIndex
+        None = 0
+    End Enum
+#End Region
 
     Class Branch
     End Class
@@ -1230,7 +1252,7 @@ Public Class AppRegistry
         Dim sql As String = "SELECT DISTINCT [AppRegistryBranchName]" _
                          & " FROM [Core].[AppRegistry]" _
                          & " ORDER BY [AppRegistryBranchName]"
-        myDs = CType(sysArgs, IDalvaVanbase).Db.ExecuteDataSet(sql)
+        myDs = CType(sysArgs, IDalvaVanbase).Db.ExecuteDataSet(CommandType.Text, sql)
         If Not myDs Is Nothing AndAlso myDs.Tables.Count > 0 Then
             Dim datRow As DataRow
             datRow = myDs.Tables(0).NewRow()
@@ -1250,7 +1272,7 @@ Public Class AppRegistry
     ''' the default. The value returned is this object's KeyValue, so the found record is loaded
     ''' into this instance and replaces the record it held.
     ''' </summary>
-    Public Function GetValue(ByVal szBranchName As String, ByVal szKeyName As String, ByVal szDefault As String) As String
+    Public Function GetValue(ByVal szBranchName As String, ByVal szKeyName As String, ByVal szDefault As String) As String Implements IRadAppRegistry.GetValue
 
         If OpenRecordByAppRegistryBranchNameKeyName(szBranchName, szKeyName).Result = IMethodResult.MethodResultStatus.OpenOK Then
             Return KeyValue
@@ -1291,7 +1313,7 @@ Public Class AppRegistry
     ''' rounds "2.5" to 2 (to even). Nothing is caught here, unlike SharedGetInt32. A missing
     ''' key returns DefaultValue.
     ''' </summary>
-    Public Function GetInt32(ByVal BranchName As String, ByVal KeyName As String, ByVal DefaultValue As Integer) As Integer
+    Public Function GetInt32(ByVal BranchName As String, ByVal KeyName As String, ByVal DefaultValue As Integer) As Integer Implements IRadAppRegistry.GetInt32
 
         If OpenRecordByAppRegistryBranchNameKeyName(BranchName, KeyName).Result = IMethodResult.MethodResultStatus.OpenOK Then
             Return CInt(KeyValue)
@@ -1305,7 +1327,7 @@ Public Class AppRegistry
     ''' SetBool writes "1" or "0". Reading goes through CInt and then CBool, so any non-zero
     ''' number, such as "-1" or "5", reads as True.
     ''' </summary>
-    Public Function GetBool(ByVal BranchName As String, ByVal KeyName As String, ByVal DefaultValue As Boolean) As Boolean
+    Public Function GetBool(ByVal BranchName As String, ByVal KeyName As String, ByVal DefaultValue As Boolean) As Boolean Implements IRadAppRegistry.GetBool
 
         Return CBool(GetInt32(BranchName, KeyName, CInt(IIf(DefaultValue, 1, 0))))
 
@@ -1316,7 +1338,7 @@ Public Class AppRegistry
     ''' only under the same culture. For example, 2.5 written as "2,5" under a comma-decimal
     ''' culture does not read back as 2.5 under a period-decimal one.
     ''' </summary>
-    Public Function GetDouble(ByVal BranchName As String, ByVal KeyName As String, ByVal DefaultValue As Double) As Double
+    Public Function GetDouble(ByVal BranchName As String, ByVal KeyName As String, ByVal DefaultValue As Double) As Double Implements IRadAppRegistry.GetDouble
 
         If OpenRecordByAppRegistryBranchNameKeyName(BranchName, KeyName).Result = IMethodResult.MethodResultStatus.OpenOK Then
             Return CDbl(KeyValue)
@@ -1331,7 +1353,7 @@ Public Class AppRegistry
     ''' ApplicationException rather than a return value. Any open result other than OpenOK or
     ''' OpenNoData throws before anything is written.
     ''' </summary>
-    Public Sub SetValue(ByVal szBranchName As String, ByVal szKeyName As String, ByVal szValue As String)
+    Public Sub SetValue(ByVal szBranchName As String, ByVal szKeyName As String, ByVal szValue As String) Implements IRadAppRegistry.SetValue
 
         Dim objMethodResult As IMethodResult = OpenRecordByAppRegistryBranchNameKeyName(szBranchName, szKeyName)
         Select Case objMethodResult.Result
@@ -1362,16 +1384,16 @@ Public Class AppRegistry
 
     End Sub
 
-    Public Sub SetInt32(ByVal BranchName As String, ByVal KeyName As String, ByVal Value As Integer)
+    Public Sub SetInt32(ByVal BranchName As String, ByVal KeyName As String, ByVal Value As Integer) Implements IRadAppRegistry.SetInt32
         ' Stored as text in KeyValue; for example, 50 becomes "50".
         SetValue(BranchName, KeyName, Value.ToString)
     End Sub
 
-    Public Sub SetBool(ByVal BranchName As String, ByVal KeyName As String, ByVal Value As Boolean)
+    Public Sub SetBool(ByVal BranchName As String, ByVal KeyName As String, ByVal Value As Boolean) Implements IRadAppRegistry.SetBool
         ' IIf returns Object, hence the CInt. The stored text is "1" or "0".
         SetValue(BranchName, KeyName, CInt(IIf(Value, 1, 0)).ToString)
     End Sub
-    Public Sub SetDouble(ByVal BranchName As String, ByVal KeyName As String, ByVal Value As Double)
+    Public Sub SetDouble(ByVal BranchName As String, ByVal KeyName As String, ByVal Value As Double) Implements IRadAppRegistry.SetDouble
         SetValue(BranchName, KeyName, Value.ToString)
     End Sub
 
@@ -1380,7 +1402,7 @@ Public Class AppRegistry
     ''' Long text lives in XMLValue, so it is not held to KeyValue's 100 characters. A missing
     ''' record and an empty value both give "".
     ''' </summary>
-    Public Function GetText(ByVal szBranchName As String, ByVal szKeyName As String) As String
+    Public Function GetText(ByVal szBranchName As String, ByVal szKeyName As String) As String Implements IRadAppRegistry.GetText
 
         If OpenRecordByAppRegistryBranchNameKeyName(szBranchName, szKeyName).Result = IMethodResult.MethodResultStatus.OpenOK Then
             Return XMLValue
@@ -1394,7 +1416,7 @@ Public Class AppRegistry
     ''' Same open-or-add pattern as SetValue, but it writes XMLValue. KeyValue on a new record
     ''' keeps its default "".
     ''' </summary>
-    Public Sub SetText(ByVal szBranchName As String, ByVal szKeyName As String, ByVal szXMLValue As String)
+    Public Sub SetText(ByVal szBranchName As String, ByVal szKeyName As String, ByVal szXMLValue As String) Implements IRadAppRegistry.SetText
 
         Dim objMethodResult As IMethodResult = OpenRecordByAppRegistryBranchNameKeyName(szBranchName, szKeyName)
         Select Case objMethodResult.Result
@@ -1429,7 +1451,7 @@ Public Class AppRegistry
     ''' A byte array that is missing, shorter than two bytes or not a readable image gives
     ''' Nothing; decode errors are not raised.
     ''' </summary>
-    Public Function GetImage(ByVal szBranchName As String, ByVal szKeyName As String) As Image
+    Public Function GetImage(ByVal szBranchName As String, ByVal szKeyName As String) As Image Implements IRadAppRegistry.GetImage
         Dim newImage As Image = Nothing
         Byte2Image(newImage, GetBytes(szBranchName, szKeyName))
         Return newImage
@@ -1439,7 +1461,7 @@ Public Class AppRegistry
     ''' A Nothing image becomes the one-byte array {0} from Image2Byte. That array is stored as
     ''' is, and GetImage reads it back as Nothing.
     ''' </summary>
-    Public Sub SetImage(ByVal szBranchName As String, ByVal szKeyName As String, ByVal value As Image)
+    Public Sub SetImage(ByVal szBranchName As String, ByVal szKeyName As String, ByVal value As Image) Implements IRadAppRegistry.SetImage
         Dim ByteArr() As Byte = Nothing
         Image2Byte(value, ByteArr)
         SetBytes(szBranchName, szKeyName, ByteArr)
@@ -1449,7 +1471,7 @@ Public Class AppRegistry
     ''' Reads AppImage only. The logo kept by CompanyLogo is Base64 text in XMLValue and is not
     ''' returned here.
     ''' </summary>
-    Public Function GetBytes(ByVal szBranchName As String, ByVal szKeyName As String) As Byte()
+    Public Function GetBytes(ByVal szBranchName As String, ByVal szKeyName As String) As Byte() Implements IRadAppRegistry.GetBytes
         Dim result As IMethodResult = OpenRecordByAppRegistryBranchNameKeyName(szBranchName, szKeyName)
         If result.Result = IMethodResult.MethodResultStatus.OpenOK Then
             Return AppImage
@@ -1461,7 +1483,7 @@ Public Class AppRegistry
     ''' <summary>
     ''' Writes AppImage as given; a Nothing array is saved as NULL.
     ''' </summary>
-    Public Sub SetBytes(ByVal szBranchName As String, ByVal szKeyName As String, ByVal value() As Byte)
+    Public Sub SetBytes(ByVal szBranchName As String, ByVal szKeyName As String, ByVal value() As Byte) Implements IRadAppRegistry.SetBytes
         Dim result As IMethodResult
         result = OpenRecordByAppRegistryBranchNameKeyName(szBranchName, szKeyName)
         Select Case result.Result

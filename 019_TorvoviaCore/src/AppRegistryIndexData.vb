@@ -5,6 +5,7 @@ Imports Torvovia.Core.Helpers
 
 
 Partial Public Class AppRegistryIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of AppRegistry)
 
     ''' <summary>
     ''' Only stores the query. Nothing runs until PaginatedList is read.

@@ -2,7 +2,7 @@ Option Strict On
 Imports System.ComponentModel.DataAnnotations
 Imports System.ComponentModel
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 Imports System.Runtime.Serialization
 Imports System.Text
 Imports System.Net.Mail
@@ -12,6 +12,14 @@ Imports System.Net.Mail
 Partial Public Class AppUser
     Inherits BaseBusinessClass
     Implements Torvovia.Interfaces.IRadUser
+#Region "Class Constants"
+    Private Const LIST_ALL_SQL As String = "SELECT * FROM [Core].[AppUser]"
+    Public Const ClassNameToText As String = "App User"
+    Public Const TABLE_NAME As String = "[Core].[AppUser]"
+    Public Const DISPLAY_FIELDNAME As String = "AppUserName"
+    Private Const LIST_SQL As String = "SELECT AppUserId, AppUserName AS [App User Name] FROM [Core].[AppUser]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY AppUserName"
+#End Region
 
 
     ''' <summary>
@@ -162,7 +170,7 @@ Partial Public Class AppUser
         End Set
     End Property
 
-    Public Property LogonName() As String
+    Public Property LogonName() As String Implements IRadUser.LogonName
         Get
             Return CStr(mDataRow(FieldNames.LogonName))
         End Get
@@ -402,7 +410,7 @@ Partial Public Class AppUser
         End Set
     End Property
 
-    Public Property IsLdapUser() As Boolean
+    Public Property IsLdapUser() As Boolean Implements IRadUser.IsLdapUser
         Get
             Return CBool(mDataRow(FieldNames.IsLdapUser))
         End Get
@@ -411,7 +419,7 @@ Partial Public Class AppUser
         End Set
     End Property
 
-    Public Property AllowStatisticsAccess() As Boolean
+    Public Property AllowStatisticsAccess() As Boolean Implements IRadUser.AllowStatisticsAccess
         Get
             Return CBool(mDataRow(FieldNames.AllowStatisticsAccess))
         End Get
@@ -1614,7 +1622,7 @@ Partial Public Class AppUser
     ''' True only when the translator group exists and this user has a link to it. Each call
     ''' queries the database.
     ''' </summary>
-    Public Function IsTranslator() As Boolean
+    Public Function IsTranslator() As Boolean Implements IRadUser.IsTranslator
         Dim TranslatorUserGroupId As Integer
 
         TranslatorUserGroupId = New AppUserGroup(mSysArgs, mDbTransaction).GetIdByCode(Constants.TRANSLATOR_GROUP_NAME)
@@ -1627,7 +1635,7 @@ Partial Public Class AppUser
         Return (New AppUserToAppUserGroup(mSysArgs, mDbTransaction).RecordCountByAppUserIdAndAppUserGroupId(CInt(Me.ID), TranslatorUserGroupId) > 0)
     End Function
 
-    Public ReadOnly Property IsAdminUser As Boolean
+    Public ReadOnly Property IsAdminUser As Boolean Implements IRadUser.IsAdminUser
         Get
             Dim AdminUserGroupId As Integer
 
@@ -1644,7 +1652,7 @@ Partial Public Class AppUser
     ''' Compares the lower-cased logon name with TORVOVIA_USER_NAME. Any other name falls through
     ''' and returns the default False.
     ''' </summary>
-    Public ReadOnly Property IsTorvoviaUser() As Boolean
+    Public ReadOnly Property IsTorvoviaUser() As Boolean Implements IRadUser.IsTorvoviaUser
         Get
             Select Case Me.LogonName.ToLower()
                 Case Constants.TORVOVIA_USER_NAME
@@ -1656,7 +1664,7 @@ Partial Public Class AppUser
 
 #Region "Findbys"
 
-    Public Function OpenRecordByAppUserLogon(logonName As String) As IMethodResult
+    Public Function OpenRecordByAppUserLogon(logonName As String) As IMethodResult Implements IRadUser.OpenRecordByAppUserLogon
         Dim filterArgs As New FilterArguments
 
         With filterArgs
@@ -1673,7 +1681,7 @@ Partial Public Class AppUser
     ''' <summary>
     ''' True when a link row exists between this user and the given group.
     ''' </summary>
-    Public Function BelongsToAppUserGroup(ByVal AppUserGroupId As Object) As Boolean
+    Public Function BelongsToAppUserGroup(ByVal AppUserGroupId As Object) As Boolean Implements IRadUser.BelongsToAppUserGroup
         Dim szSql As String
         Dim nCount As Integer
 
@@ -1760,9 +1768,9 @@ Partial Public Class AppUser
     End Property
     Private mAppUserRegistry As AppUserRegistry
 
-    Public Sub LogOff()
+    Public Sub LogOff() Implements IRadUser.LogOff
         MyBase.SaveRecordAudit(IRadAudit.AuditAction.ActionAppUserLogoff)
-        mSysArgs.MetricsRecorder.AddMetric(New Interfaces.Metrics.MetricItem(Interfaces.Constants.ApplicationMetricActivityIndex.UserLoggedOn, String.Empty))
+        mSysArgs.MetricsRecorder.AddMetric(New Interfaces.Metrics.MetricItem(Interfaces.Constants.ApplicationMetricActivityIndex.UserLoggedOff, String.Empty))
     End Sub
     ''' <summary>
     ''' Authenticates a logon name and password against this record. On every failure path the
@@ -1770,7 +1778,7 @@ Partial Public Class AppUser
     ''' records the connection, sets the session user in mSysArgs, applies the password-age
     ''' policy and resets the strike count.
     ''' </summary>
-    Public Function Login(ByVal logonName As String, ByVal passWord As String) As IMethodResult
+    Public Function Login(ByVal logonName As String, ByVal passWord As String) As IMethodResult Implements IRadUser.Login
         Dim returnResult As IMethodResult
         ' ensure the standard admin users are setup in the core.
         Me.CreateAdminAppUserIfMissing()
@@ -1835,7 +1843,7 @@ Partial Public Class AppUser
         Select Case Me.AppUserTypeId
             ' These two user types are exempt from the password-age policy and always log in
             ' when credentials pass.
-            Case (AppUserType.AppUserTypes.SoftwareTester), (AppUserType.AppUserTypes.VelleVikProgrammer)
+            Case (AppUserType.AppUserTypeIndex.SoftwareTester), (AppUserType.AppUserTypeIndex.VelleVikProgrammer)
                 MyBase.SaveRecordAudit(IRadAudit.AuditAction.ActionAppUserLogin)
                 returnResult = New MethodResult(MethodResultStatus.Successful)
             Case Else
@@ -1868,7 +1876,7 @@ Partial Public Class AppUser
         Return (returnResult)
     End Function
 
-    Public Sub MetricsRecorderInit()
+    Public Sub MetricsRecorderInit() Implements IRadUser.MetricsRecorderInit
         mSysArgs.MetricsRecorder.Init(Me.LogonName)
         mSysArgs.MetricsRecorder.AddMetric(New Interfaces.Metrics.MetricItem(Interfaces.Constants.ApplicationMetricActivityIndex.UserLoggedIn, String.Empty))
     End Sub
@@ -1981,42 +1989,42 @@ Partial Public Class AppUser
     ''' Registry values are keyed by user ID, so nothing is stored for an unsaved user. ID is
     ''' boxed, and Equals(0) matches the Integer 0 held by an unsaved row.
     ''' </summary>
-    Public Sub UserRegistrySetValue(ByVal szBranchName As String, ByVal szKeyName As String, ByVal szValue As String)
+    Public Sub UserRegistrySetValue(ByVal szBranchName As String, ByVal szKeyName As String, ByVal szValue As String) Implements IRadUser.UserRegistrySetValue
         If Me.ID.Equals(0) Then Exit Sub
         Me.UserRegistry.SetValue(Me.ID, szBranchName, szKeyName, szValue)
     End Sub
     ''' <summary>
     ''' An unsaved user gets an empty string here, not szDefault.
     ''' </summary>
-    Public Function UserRegistryGetValue(ByVal szBranchName As String, ByVal szKeyName As String, ByVal szDefault As String) As String
+    Public Function UserRegistryGetValue(ByVal szBranchName As String, ByVal szKeyName As String, ByVal szDefault As String) As String Implements IRadUser.UserRegistryGetValue
         If Me.ID.Equals(0) Then Return ("")
         Return Me.UserRegistry.GetValue(CInt(Me.ID), szBranchName, szKeyName, szDefault)
 
     End Function
-    Public Sub UserRegistrySetText(ByVal szBranchName As String, ByVal szKeyName As String, ByVal szText As String)
+    Public Sub UserRegistrySetText(ByVal szBranchName As String, ByVal szKeyName As String, ByVal szText As String) Implements IRadUser.UserRegistrySetText
         ' If user has not yet been created, then don't attempt to add text values.
         If Me.ID.Equals(0) Then Exit Sub
         Me.UserRegistry.SetText(CInt(Me.ID), szBranchName, szKeyName, szText)
     End Sub
-    Public Function UserRegistryGetText(ByVal szBranchName As String, ByVal szKeyName As String) As String
+    Public Function UserRegistryGetText(ByVal szBranchName As String, ByVal szKeyName As String) As String Implements IRadUser.UserRegistryGetText
         ' If record has not yet been created, then don't attempt to retrieve registry items.
         If Me.ID.Equals(0) Then Return ("")
         Return Me.UserRegistry.GetText(CInt(Me.ID), szBranchName, szKeyName)
     End Function
 
     ' Security Methods
-    Public Function ListAsDataTableByParent(ByVal AppAssemblyName As String, ByVal ParentName As String, ByVal ChildName As String, ByVal KeyName As String) As System.Data.DataTable
+    Public Function ListAsDataTableByParent(ByVal AppAssemblyName As String, ByVal ParentName As String, ByVal ChildName As String, ByVal KeyName As String) As System.Data.DataTable Implements IRadUser.ListAsDataTableByParent
         Return ObjectSecurityMap.ListAsDataTableByParent(mDb, AppAssemblyName, ParentName, ChildName, KeyName, CInt(Me.ID))
     End Function
-    Public Function ListAsDataTableByParent(ByVal AppAssemblyName As String, ByVal ParentName As String) As System.Data.DataTable
+    Public Function ListAsDataTableByParent(ByVal AppAssemblyName As String, ByVal ParentName As String) As System.Data.DataTable Implements IRadUser.ListAsDataTableByParent
         Return ObjectSecurityMap.ListAsDataTableByParent(mDb, AppAssemblyName, ParentName, CInt(Me.ID))
     End Function
-    Public Function FormSecurityIsReadOnly(ByVal formName As String, ByVal formTypeName As String) As Boolean
+    Public Function FormSecurityIsReadOnly(ByVal formName As String, ByVal formTypeName As String) As Boolean Implements IRadUser.FormSecurityIsReadOnly
         Return ObjectSecurityMap.FormSecurityIsDisabled(mDb, formName, formTypeName, CInt(Me.ID))
     End Function
 
     <Obsolete("dont use")>
-    Public Function UserGroupCount(ByRef MyDb As Microsoft.Practices.EnterpriseLibrary.Data.Database, ByVal nUserId As Integer) As Integer
+    Public Function UserGroupCount(ByRef MyDb As Microsoft.Practices.EnterpriseLibrary.Data.Database, ByVal nUserId As Integer) As Integer Implements IRadUser.UserGroupCount
 
         Dim nCount As Integer
         Dim sSql As String
@@ -2034,7 +2042,7 @@ Partial Public Class AppUser
     ''' <summary>
     ''' An unsaved user gets the supplied default back.
     ''' </summary>
-    Public Function UserRegistryGetBool(ByVal szBranchName As String, ByVal szKeyName As String, ByVal bDefault As Boolean) As Boolean
+    Public Function UserRegistryGetBool(ByVal szBranchName As String, ByVal szKeyName As String, ByVal bDefault As Boolean) As Boolean Implements IRadUser.UserRegistryGetBool
         If Me.ID.Equals(0) Then Return (bDefault)
         Return Me.UserRegistry.GetBool(CInt(Me.ID), szBranchName, szKeyName, bDefault)
     End Function
@@ -2042,11 +2050,11 @@ Partial Public Class AppUser
         If Me.ID.Equals(0) Then Return (dblDefault)
         Return Me.UserRegistry.GetDouble(CInt(Me.ID), szBranchName, szKeyName, dblDefault)
     End Function
-    Public Function UserRegistryGetInt(ByVal szBranchName As String, ByVal szKeyName As String, ByVal nDefault As Integer) As Integer
+    Public Function UserRegistryGetInt(ByVal szBranchName As String, ByVal szKeyName As String, ByVal nDefault As Integer) As Integer Implements IRadUser.UserRegistryGetInt
         If Me.ID.Equals(0) Then Return (nDefault)
         Return Me.UserRegistry.GetInt32(CInt(Me.ID), szBranchName, szKeyName, nDefault)
     End Function
-    Public Sub UserRegistrySetBool(ByVal szBranchName As String, ByVal szKeyName As String, ByVal Value As Boolean)
+    Public Sub UserRegistrySetBool(ByVal szBranchName As String, ByVal szKeyName As String, ByVal Value As Boolean) Implements IRadUser.UserRegistrySetBool
         If Me.ID.Equals(0) Then Exit Sub
         Me.UserRegistry.SetBool(CInt(Me.ID), szBranchName, szKeyName, Value)
     End Sub
@@ -2054,7 +2062,7 @@ Partial Public Class AppUser
         If Me.ID.Equals(0) Then Exit Sub
         Me.UserRegistry.SetDouble(CInt(Me.ID), szBranchName, szKeyName, Value)
     End Sub
-    Public Sub UserRegistrySetInt(ByVal szBranchName As String, ByVal szKeyName As String, ByVal Value As Integer)
+    Public Sub UserRegistrySetInt(ByVal szBranchName As String, ByVal szKeyName As String, ByVal Value As Integer) Implements IRadUser.UserRegistrySetInt
         If Me.ID.Equals(0) Then Exit Sub
         Me.UserRegistry.SetInt32(CInt(Me.ID), szBranchName, szKeyName, Value)
     End Sub
@@ -2083,7 +2091,7 @@ Partial Public Class AppUser
     ''' Stored as one text value with entries joined by '|'. An entry that itself contains '|'
     ''' comes back split into several entries.
     ''' </summary>
-    Public Property MRUSentTo As List(Of String)
+    Public Property MRUSentTo As List(Of String) Implements IRadUser.MRUSentTo
         Get
             Dim ret As New List(Of String)
             Dim szList As String = UserRegistryGetText(Constants.SECTION_MailSettings, Constants.KEY_MailSettings_MRUSentTo)
@@ -2117,7 +2125,7 @@ Partial Public Class AppUser
     ''' <summary>
     ''' 0 is returned when no value is stored or the user is unsaved.
     ''' </summary>
-    Public Property StatisticControlRefreshTime() As Integer
+    Public Property StatisticControlRefreshTime() As Integer Implements IRadUser.StatisticControlRefreshTime
         Get
             Return UserRegistryGetInt(Constants.SECTION_General, Constants.KEY_General_StatisticsCanvasRefreshTime, 0)
         End Get
@@ -2126,7 +2134,7 @@ Partial Public Class AppUser
         End Set
     End Property
 
-    Public Property BccMeOnSentEmails As Boolean
+    Public Property BccMeOnSentEmails As Boolean Implements IRadUser.BccMeOnSentEmails
         Get
             Return UserRegistryGetBool(Constants.SECTION_MailSettings, Constants.KEY_MailSettings_BCCMeOnSentEmails, False)
         End Get
@@ -2135,7 +2143,7 @@ Partial Public Class AppUser
         End Set
     End Property
 
-    Public Property SmtpServer As String
+    Public Property SmtpServer As String Implements IRadUser.SmtpServer
         Get
             Return UserRegistryGetValue(Constants.SECTION_MailSettings, Constants.KEY_MailSettings_SmtpServer, "")
         End Get
@@ -2144,7 +2152,7 @@ Partial Public Class AppUser
         End Set
     End Property
 
-    Public Property SMTPUserName As String
+    Public Property SMTPUserName As String Implements IRadUser.SMTPUserName
         Get
             Return UserRegistryGetValue(Constants.SECTION_MailSettings, Constants.KEY_MailSettings_SmtpUserName, "")
         End Get
@@ -2153,7 +2161,7 @@ Partial Public Class AppUser
         End Set
     End Property
 
-    Public Property SMTPPassword As String
+    Public Property SMTPPassword As String Implements IRadUser.SMTPPassword
         Get
             Return UserRegistryGetValue(Constants.SECTION_MailSettings, Constants.KEY_MailSettings_SmtpPassword, "")
         End Get
@@ -2166,7 +2174,7 @@ Partial Public Class AppUser
     ''' True when an SMTP server is set for the user or the application, and the user's email
     ''' address is present and valid.
     ''' </summary>
-    Public Function ValidateEmailSettings() As Boolean
+    Public Function ValidateEmailSettings() As Boolean Implements IRadUser.ValidateEmailSettings
         Dim appReg As New AppRegistry(mSysArgs, mDbTransaction)
 
         If SmtpServer = "" AndAlso appReg.SmtpServer = "" Then Return False
@@ -2401,6 +2409,29 @@ Partial Public Class AppUser
 #End Region
 
     Partial Public Class FieldNames
+        Public Const AccountLockedDate As String = "AccountLockedDate"
+        Public Const Activated As String = "Activated"
+        Public Const ActivationGuid As String = "ActivationGuid"
+        Public Const AllowStatisticsAccess As String = "AllowStatisticsAccess"
+        Public Const AppUserName As String = "AppUserName"
+        Public Const AppUserTypeId As String = "AppUserTypeId"
+        Public Const AuthenticationStrikeCount As String = "AuthenticationStrikeCount"
+        Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+        Public Const CreatedDateTime As String = "CreatedDateTime"
+        Public Const DeletedDate As String = "DeletedDate"
+        Public Const EmailAddress As String = "EmailAddress"
+        Public Const ID As String = "ID"
+        Public Const IsLdapUser As String = "IsLdapUser"
+        Public Const IsProtected As String = "IsProtected"
+        Public Const LastLoginAttempt As String = "LastLoginAttempt"
+        Public Const LogonName As String = "LogonName"
+        Public Const Password As String = "Password"
+        Public Const PasswordChangedDate As String = "PasswordChangedDate"
+        Public Const PasswordHistory As String = "PasswordHistory"
+        Public Const ReturnId As String = "ReturnId"
+        Public Const Supervisor As String = "Supervisor"
+        Public Const UseEnterKeyAsTab As String = "UseEnterKeyAsTab"
+        Public Const WhereId As String = "WhereId"
 
         ''' <summary>
         ''' Lists every column of the record, including CreatedDateTime and ConcurTimeStamp,

@@ -18,6 +18,22 @@ Imports Torvovia.Interfaces
 <DataContract()> _
 Partial Public Class AppUserConnectionAction
   Inherits BaseBusinessClass
+#Region "Enums"
+  ''' <summary>
+  ''' The [Core].[AppUserConnectionAction] ids.
+  ''' </summary>
+  Public Enum AppUserConnectionActionIndex
+    Login = 1
+    Logout = 2
+  End Enum
+#End Region
+#Region "Class Constants"
+  Public Const TABLE_NAME As String = "[Core].[AppUserConnectionAction]"
+  Public Shared ReadOnly Property ClassNameToText As String = "App User Connection Action"
+  Public Const DISPLAY_FIELDNAME As String = "AppUserConnectionActionName"
+  Private Const LIST_SQL As String = "SELECT AppUserConnectionActionID, AppUserConnectionActionName AS [App User Connection Action Name] FROM [Core].[AppUserConnectionAction]"
+  Private Const LIST_SQL_ORDER_BY As String = " ORDER BY AppUserConnectionActionName"
+#End Region
 
 #Region " Methods - Override from BaseClass "
   ''' <summary>

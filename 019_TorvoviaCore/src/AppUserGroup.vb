@@ -41,6 +41,14 @@ Imports Torvovia.Interfaces
 <System.Runtime.Serialization.DataContract()> _
 Partial Public Class AppUserGroup
     Inherits BaseBusinessClass
+    Private _IdentityInsertOn As Boolean
+#Region "Class Constants"
+    Public Const ClassNameToText As String = "App User Group"
+    Public Const TABLE_NAME As String = "[Core].[AppUserGroup]"
+    Public Const DISPLAY_FIELDNAME As String = "AppUserGroupName"
+    Private Const LIST_SQL As String = "SELECT AppUserGroupId, AppUserGroupName AS [App User Group Name] FROM [Core].[AppUserGroup]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY AppUserGroupName"
+#End Region
 
 
 #Region "Public Public Shared Methods"
@@ -1233,6 +1241,10 @@ Partial Public Class AppUserGroup
 #Region "FieldNames"
 
     Partial Public Class FieldNames
+        Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+        Public Const CreatedDateTime As String = "CreatedDateTime"
+        Public Const DeletedDate As String = "DeletedDate"
+        Public Const LdapSamAccountName As String = "LdapSamAccountName"
 
         Public Shared Function ToArray() As [String]()
             Return New [String]() {"AppUserGroupId", "AppUserGroupName", CreatedDateTime, ConcurTimeStamp, DeletedDate, LdapSamAccountName}

@@ -8,6 +8,12 @@ Imports Torvovia.Interfaces
 <DataContract()>
 Partial Public Class AppUserGroupToObjectSecurityGroup
 	Inherits BaseBusinessClass
+#Region "Class Constants"
+	Public Const ClassNameToText As String = "App User Group To Object Security Group"
+	Public Const TABLE_NAME As String = "[Core].[AppUserGroupToObjectSecurityGroup]"
+	Private Const LIST_SQL As String = "SELECT AppUserGroupToObjectSecurityGroupId, AppUserGroupId AS [App User Group Id], ObjectSecurityGroupId AS [Object Security Group Id] FROM [Core].[AppUserGroupToObjectSecurityGroup]"
+	Private Const LIST_SQL_ORDER_BY As String = " ORDER BY AppUserGroupToObjectSecurityGroupId"
+#End Region
 
 	''' <summary>
 	''' Maps property names to column names for filter expressions. Any property not listed throws
@@ -1263,6 +1269,10 @@ Partial Public Class AppUserGroupToObjectSecurityGroup
 	End Class
 
 	Partial Public Class FieldNames
+		Public Const AppUserGroupId As String = "AppUserGroupId"
+		Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+		Public Const CreatedDateTime As String = "CreatedDateTime"
+		Public Const ObjectSecurityGroupId As String = "ObjectSecurityGroupId"
 
 		Public Shared Function ToArray() As String()
 

@@ -1,4 +1,5 @@
 Partial Public Class AppUserGroupToObjectSecurityGroupIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of AppUserGroupToObjectSecurityGroup)
   Private _Page As Integer?
   Private _PageSize As Integer
   Private _AppUserGroupId As Integer

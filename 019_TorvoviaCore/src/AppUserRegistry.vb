@@ -14,6 +14,13 @@ Imports Torvovia.Interfaces
 <DataContract()>
 Partial Public Class AppUserRegistry
     Inherits BaseBusinessClass
+#Region "Class Constants"
+    Public Shared ReadOnly Property ClassNameToText As String = "App User Registry"
+    Public Const TABLE_NAME As String = "[Core].[AppUserRegistry]"
+    Public Const DISPLAY_FIELDNAME As String = "BranchName"
+    Private Const LIST_SQL As String = "SELECT AppUserRegistryId, AppUserId AS [App User Id], BranchName AS [Branch Name], KeyName AS [Key Name], KeyValue AS [Key Value], XMLValue AS [XML Value] FROM [Core].[AppUserRegistry]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY BranchName"
+#End Region
 
     ''' <summary>
     ''' Maps a property used in a filter expression to its column name. Any property not listed
@@ -1294,6 +1301,12 @@ Partial Public Class AppUserRegistry
         End Property
     End Class
     Partial Public Class FieldNames
+        Public Const AppUserId As String = "AppUserId"
+        Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+        Public Const CreatedDateTime As String = "CreatedDateTime"
+        Public Const KeyName As String = "KeyName"
+        Public Const KeyValue As String = "KeyValue"
+        Public Const XMLValue As String = "XMLValue"
         Public Shared Function ToArray() As String()
             Return {"AppUserRegistryId", AppUserId, "BranchName", KeyName, KeyValue, XMLValue, ConcurTimeStamp, CreatedDateTime}
         End Function

@@ -1,4 +1,5 @@
 Partial Public Class AppUserRegistryIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of AppUserRegistry)
   Private _Page As Integer?
   Private _PageSize As Integer
   Private _AppUserId As Integer

@@ -11,6 +11,12 @@ Imports Dapper
 <DataContract()> _
 Partial Public Class AppUserToAppUserGroup
     Inherits BaseBusinessClass
+    Private mAppUser As AppUser
+    Private mAppUserGroup As AppUserGroup
+#Region "Class Constants"
+    Public Const ClassNameToText As String = "App User To App User Group"
+    Public Const TABLE_NAME As String = "[Core].[AppUserToAppUserGroup]"
+#End Region
 #Region " Property FieldNames Needed For Filtering Expressions "
 
     ''' <summary>

@@ -1,4 +1,5 @@
 Partial Public Class AppUserToAppUserGroupIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of AppUserToAppUserGroup)
   Private _Page As Integer?
   Private _PageSize As Integer
   Private _AppUserId As Integer

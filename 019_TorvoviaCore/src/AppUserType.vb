@@ -11,6 +11,22 @@ Imports System.ComponentModel.DataAnnotations
 
 <DataContract()> Partial Public Class AppUserType
 	Inherits BaseBusinessClass
+#Region "Enums"
+	''' <summary>
+	''' [Core].[AppUserType] ids of the user types that the logon treats specially.
+	''' </summary>
+	Public Enum AppUserTypeIndex
+		SoftwareTester = 3
+		VelleVikProgrammer = 4
+	End Enum
+#End Region
+#Region "Class Constants"
+    Public Const ClassNameToText As String = "App User Type"
+    Public Const TABLE_NAME As String = "[Core].[AppUserType]"
+    Public Const DISPLAY_FIELDNAME As String = "AppUserTypeName"
+    Private Const LIST_SQL As String = "SELECT AppUserTypeId, AppUserTypeName AS [App User Type Name], IsProtected AS [Is Protected] FROM [Core].[AppUserType]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY AppUserTypeName"
+#End Region
 
 #Region "FilterArguments"
 
@@ -81,6 +97,10 @@ Imports System.ComponentModel.DataAnnotations
 
 #Region "FieldNames"
 	Partial Public Class FieldNames
+		Public Const ConcurTimestamp As String = "ConcurTimestamp"
+		Public Const CreatedDateTime As String = "CreatedDateTime"
+		Public Const DeletedDate As String = "DeletedDate"
+		Public Const IsProtected As String = "IsProtected"
 		Public Shared Function ToArray() As String()
 			' This list feeds both InitDataRow and GetFieldNames.
 			Return {"AppUserTypeId", "AppUserTypeName", CreatedDateTime, DeletedDate, ConcurTimestamp, IsProtected}

@@ -9,6 +9,13 @@ Imports Torvovia.Interfaces.WelteLix
 #Region " ApplicationMetric Class "
 Partial Public Class ApplicationMetric
   Inherits WelteLix.BaseBusinessClass
+#Region "Class Constants"
+  Public Const TABLE_NAME As String = "[Core].[ApplicationMetric]"
+  Public Const PRIMARY_KEY_FIELDNAME As String = "ApplicationMetricId"
+  Public Const DISPLAY_FIELDNAME As String = "MachineName"
+  Private Const LIST_SQL As String = "SELECT ApplicationMetricId, MachineName AS [Machine Name], UserName AS [User Name], ProductName AS [Product Name], SessionId AS [Session Id], Dated AS [Dated], ApplicationMetricActivityId AS [Application Metric Activity Id], ObjectName AS [Object Name], OptionalDetail AS [Optional Detail], FormId AS [Form Id], Duration AS [Duration] FROM [Core].[ApplicationMetric]"
+  Private Const LIST_SQL_ORDER_BY As String = " ORDER BY MachineName"
+#End Region
 
   ''' <summary>
   ''' Returns this class's own filter type so the casts in FetchList and the uniqueness check
@@ -1344,7 +1351,7 @@ Partial Public Class ApplicationMetric
 
 #Region "Constructor"
 
-  Public Sub New(ByVal sysArgs As Interfaces.ISystemArguments, ByRef dbTrans As DbTransaction)
+  Public Sub New(ByVal sysArgs As Interfaces.ISystemArguments, Optional ByRef dbTrans As DbTransaction = Nothing)
     MyBase.New(sysArgs, dbTrans)
   End Sub
 

@@ -5,6 +5,13 @@ Imports System.Reflection
 
 Partial Public Class ApplicationMetricActivity
     Inherits Torvovia.Core.WelteLix.BaseBusinessClass
+#Region "Class Constants"
+    Public Const TABLE_NAME As String = "[Core].[ApplicationMetricActivity]"
+    Public Const PRIMARY_KEY_FIELDNAME As String = "ApplicationMetricActivityId"
+    Public Const DISPLAY_FIELDNAME As String = "ActivityName"
+    Private Const LIST_SQL As String = "SELECT ApplicationMetricActivityId, ActivityName AS [Activity Name] FROM [Core].[ApplicationMetricActivity]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY ActivityName"
+#End Region
 
     Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
         Return New FilterArguments
@@ -648,7 +655,7 @@ Partial Public Class ApplicationMetricActivity
 
 
 
-    Public Sub New(ByVal sysArgs As ISystemArguments, ByRef dbTrans As Common.DbTransaction)
+    Public Sub New(ByVal sysArgs As ISystemArguments, Optional ByRef dbTrans As Common.DbTransaction = Nothing)
         MyBase.New(sysArgs, dbTrans)
     End Sub
 
@@ -754,6 +761,10 @@ Partial Public Class ApplicationMetricActivity
     End Class
 
     Partial Public Class FieldNames
+        Public Const Active As String = "Active"
+        Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+        Public Const CreatedDateTime As String = "CreatedDateTime"
+        Public Const DeletedDate As String = "DeletedDate"
         Public Shared Function ToArray() As String()
             Dim f() As String = {"ApplicationMetricActivityId",
                                     "ActivityName", Active, DeletedDate, CreatedDateTime, ConcurTimeStamp}

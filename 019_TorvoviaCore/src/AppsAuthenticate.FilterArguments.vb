@@ -4,10 +4,7 @@ Imports System.Data
 Imports System.Data.Common
 Imports System.Data.SqlClient
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
-Imports Torvovia.Interfaces.IFilterArguments
 Imports Torvovia.Interfaces.IBusinessObject
-Imports Torvovia.Interfaces.IObjectEvents
 
 Partial Class AppAuthenticate
 
@@ -97,6 +94,10 @@ Partial Class AppAuthenticate
   End Class
 
   Partial Public Class FieldNames
+      Public Const CommandLineSecret As String = "CommandLineSecret"
+      Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+      Public Const CreatedDateTime As String = "CreatedDateTime"
+      Public Const DeletedDate As String = "DeletedDate"
 
     Public Shared Function ToArray() As String()
       ' The entries follow the column order of DataTableInit. The last four are FieldNames

@@ -15,6 +15,20 @@ Imports System.Linq
 Partial Public Class Audit
 	Inherits BaseBusinessClass
 	Implements IRadAudit
+	Private mnAppUserId As Integer
+	Private mszDevice As String
+    Private _appUser As AppUser
+    Private _auditAction As AuditAction
+#Region "Class Constants"
+	Private Const COMPARE_TABLE_FIELD_FieldName As String = "FieldName"
+	Private Const COMPARE_TABLE_FIELD_OrigValue As String = "OrigValue"
+	Private Const COMPARE_TABLE_FIELD_NewValue As String = "NewValue"
+	Private Const LIST_SQL As String = "SELECT AuditId, ObjectType, AuditActionId, EventDate, ObjectState, AppUserId, DeviceName, ConcurTimeStamp FROM [Core].[Audit]"
+	Private Const LIST_SQL_ORDER_BY As String = " ORDER BY EventDate"
+	Public Const ClassNameToText As String = "Audit"
+	Public Const TABLE_NAME As String = "[Core].[Audit]"
+	Public Const DISPLAY_FIELDNAME As String = "DeviceName"
+#End Region
 
 	Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
 		Return New FilterArguments
@@ -1266,7 +1280,7 @@ Partial Public Class Audit
 		End With
 	End Sub
 
-	Public Sub CreateAudit(ByVal MyDbTransaction As DbTransaction, ByVal objectType As String, ByVal eAuditAction As IRadAudit.AuditAction, ByVal message As String)
+	Public Sub CreateAudit(ByVal MyDbTransaction As DbTransaction, ByVal objectType As String, ByVal eAuditAction As IRadAudit.AuditAction, ByVal message As String) Implements IRadAudit.CreateAudit
 		' The entry is written in the caller's transaction and under the current system user, not
 		' under this instance's AppUserId.
 		Dim auditObject As New Audit(mSysArgs, MyDbTransaction, CInt(mSysArgs.AppUserId), mszDevice)
@@ -1286,7 +1300,7 @@ Partial Public Class Audit
 		End If
 	End Sub
 
-	Public Sub CreateAudit(ByVal e As Torvovia.Interfaces.CreateAuditArguments)
+	Public Sub CreateAudit(ByVal e As Torvovia.Interfaces.CreateAuditArguments) Implements IRadAudit.CreateAudit
 		Dim lines As New StringBuilder
 		lines.AppendLine(String.Format("<{0}>", Me.ObjectType))
 		' Each column is passed to the business object's BeforeAuditColumnWrite before its line is
@@ -1301,7 +1315,7 @@ Partial Public Class Audit
 	End Sub
 
 	<Obsolete("Use Sub CreateAudit(e As CreateAuditArguments) instead.")>
-	Public Sub CreateAudit(ByVal MyDbTransaction As DbTransaction, ByVal objectType As String, ByVal eAuditAction As IRadAudit.AuditAction, ByVal datTable As DataTable)
+	Public Sub CreateAudit(ByVal MyDbTransaction As DbTransaction, ByVal objectType As String, ByVal eAuditAction As IRadAudit.AuditAction, ByVal datTable As DataTable) Implements IRadAudit.CreateAudit
 		Dim _XMLData As New StringBuilder
 		' The object tags each sit on their own line, with exactly one space between field name
 		' and DataRowVersion. HistoryXmlDataToRecords and the LIKE search depend on this layout.
@@ -1664,6 +1678,12 @@ Partial Public Class Audit
 #Region "Audit FieldNames"
 
 	Partial Public Class FieldNames
+		Public Const AppUserId As String = "AppUserId"
+		Public Const AuditActionId As String = "AuditActionId"
+		Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+		Public Const EventDate As String = "EventDate"
+		Public Const ObjectState As String = "ObjectState"
+		Public Const ObjectType As String = "ObjectType"
 		Public Shared Function ToArray() As String()
 			Return { _
 			 "AuditId", _

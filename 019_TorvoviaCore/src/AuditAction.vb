@@ -12,6 +12,13 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 <DataContract>
 Partial Public Class AuditAction
 Inherits BaseBusinessClass
+#Region "Class Constants"
+    Public Const ClassNameToText As String = "Audit Action"
+Public Const TABLE_NAME As String = "[Core].[AuditAction]"
+Public Const DISPLAY_FIELDNAME As String = "AuditActionName"
+Private Const LIST_SQL As String = "SELECT AuditActionId, AuditActionName AS [Audit Action Name] FROM [Core].[AuditAction]"
+Private Const LIST_SQL_ORDER_BY As String = " ORDER BY AuditActionName"
+#End Region
 
     ''' <summary>
     ''' Maps property names used in filter expressions to column names. Any property not listed
@@ -1009,6 +1016,9 @@ Inherits BaseBusinessClass
         End Sub
     End Class
     Partial Public Class FieldNames
+        Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+        Public Const CreatedDateTime As String = "CreatedDateTime"
+        Public Const DeletedDate As String = "DeletedDate"
         Public Shared Function ToArray() As String()
             Return New String() {"AuditActionId", "AuditActionName", CreatedDateTime, ConcurTimeStamp, DeletedDate}
         End Function

@@ -1,4 +1,5 @@
 Partial Public Class AuditIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of Audit)
   Private _page As Integer?
   Private _pageSize As Integer
   Private _auditActionId As Integer

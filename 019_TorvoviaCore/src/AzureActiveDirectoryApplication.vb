@@ -3,6 +3,13 @@ Imports Torvovia.Interfaces
 
 Partial Public Class AzureActiveDirectoryApplication
     Inherits WelteLix.BaseBusinessClass
+#Region "Class Constants"
+    Public Const TABLE_NAME As String = "[Core].[AzureActiveDirectoryApplication]"
+    Public Const PRIMARY_KEY_FIELDNAME As String = "AzureActiveDirectoryApplicationId"
+    Public Const DISPLAY_FIELDNAME As String = "AzureActiveDirectoryApplicationName"
+    Private Const LIST_SQL As String = "SELECT AzureActiveDirectoryApplicationId, AzureActiveDirectoryApplicationName AS [Azure Active Directory Application Name], ApplicationID AS [Application ID], ReplyUrl AS [Reply Url], Notes AS [Notes] FROM [Core].[AzureActiveDirectoryApplication]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY AzureActiveDirectoryApplicationName"
+#End Region
 #Region "Framework"
     ''' <summary>
     ''' FetchList casts to this nested FilterArguments type, so this factory must keep returning it.
@@ -567,7 +574,7 @@ Public Overrides Function GetModuleTableData() As Interfaces.ModuleTableDataValu
     Public Overrides Function ObjectType() As String
         Return Me.GetType.Name
     End Function
-    Public Sub New(ByVal sysArgs As Interfaces.ISystemArguments, ByRef dbTrans As System.Data.Common.DbTransaction)
+    Public Sub New(ByVal sysArgs As Interfaces.ISystemArguments, Optional ByRef dbTrans As System.Data.Common.DbTransaction = Nothing)
         MyBase.New(sysArgs, dbTrans)
     End Sub
     Public Overrides Sub NewCommon(dbTrans As System.Data.Common.DbTransaction)
@@ -666,6 +673,12 @@ Public Overrides Function GetModuleTableData() As Interfaces.ModuleTableDataValu
     ''' Simple class with properties matching table field names, used for Report generation.
     ''' </summary>
     Partial Public Class FieldNames
+        Public Const ApplicationId As String = "ApplicationId"
+        Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+        Public Const CreatedDateTime As String = "CreatedDateTime"
+        Public Const DeletedDate As String = "DeletedDate"
+        Public Const Notes As String = "Notes"
+        Public Const ReplyUrl As String = "ReplyUrl"
         Public Shared Shadows Function ToArray() As String()
             Return New String() {"AzureActiveDirectoryApplicationId", "AzureActiveDirectoryApplicationName", ApplicationId, ReplyUrl, Notes, DeletedDate, CreatedDateTime, ConcurTimeStamp}
         End Function

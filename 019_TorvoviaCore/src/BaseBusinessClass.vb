@@ -13,7 +13,10 @@ Imports System.Linq.Expressions
 Partial Public MustInherit Class BaseBusinessClass
     Inherits BaseGenericClass
     Implements IExtensibleDataObject, IComparable, IDataObject, IDalvaVanSyncObject, IRadAuditableBusinessObject
+    Private _Audit As Audit
     Public Const MULTI_KEY_FIELD_SEPERATOR As String = "__"
+    Protected Shared ReadOnly Property ConcurrencyErrorMessage As String = "This record has been modified by another user."
+    Public SkipDbUniquesness As Boolean
     Protected mSysArgs As ISystemArguments
     Protected mDb As Database
     Protected mDbTransaction As DbTransaction
@@ -172,6 +175,15 @@ Partial Public MustInherit Class BaseBusinessClass
     End Function
 
     ''' <summary>
+    ''' The cached member object of the name, opened on the given key unless it already holds it.
+    ''' </summary>
+    Protected Overridable Function LateLoadBusinessObject(Of T As IDataObject)(ByVal oID As Object, ByVal cMemberName As String) As T
+        Dim lateObject As T = GetLateLoadingMember(Of T)(cMemberName)
+        If Not Object.Equals(lateObject.ID, oID) Then lateObject.OpenRecord(oID)
+        Return lateObject
+    End Function
+
+    ''' <summary>
     ''' One instance per member name is created with this object's arguments and transaction and
     ''' then reused. T needs a public constructor taking (ISystemArguments, DbTransaction). A
     ''' later transaction change does not reach instances already cached.
@@ -264,7 +276,7 @@ Partial Public MustInherit Class BaseBusinessClass
         Return updateSQL.ToString()
     End Function
 
-    Public Function BulkUpdateFields(ByVal ids As List(Of Integer), useTransaction As Boolean, ByVal ParamArray fields() As BulkUpdateField) As IMethodResult Implements IRadAuditableBulkUpdateable.BulkUpdateFields
+    Public Function BulkUpdateFields(ByVal ids As List(Of Integer), useTransaction As Boolean, ByVal ParamArray fields() As BulkUpdateField) As IMethodResult
 
         ' An empty id list returns Good without touching the database.
         If ids.Count = 0 Then
@@ -282,7 +294,7 @@ Partial Public MustInherit Class BaseBusinessClass
     End Function
 
 
-    Public Function BulkUpdateFields(ByVal fargs As BaseFilterArguments, useTransaction As Boolean, ByVal ParamArray fields() As BulkUpdateField) As IMethodResult Implements IRadAuditableBulkUpdateableByFilters.BulkUpdateFields
+    Public Function BulkUpdateFields(ByVal fargs As BaseFilterArguments, useTransaction As Boolean, ByVal ParamArray fields() As BulkUpdateField) As IMethodResult
 
         If DbTransaction Is Nothing AndAlso useTransaction Then
             Return Util.WrapActionInTransaction(SysArgs, Function(tx) BulkUpdateFields(SysArgs, tx, Nothing, fargs, fields), False)
@@ -506,7 +518,7 @@ Partial Public MustInherit Class BaseBusinessClass
                     Return New MethodResult(IMethodResult.MethodResultStatus.Good)
                 End If
 
-            Case ISystemArguments.ClientTypeIndex.Proxy
+            Case ISystemArguments.ClientTypeIndex.Windows
 
                 Dim cmd As DbCommand = CreateOpenRecordDbCommand(filterArgs)
                 Return OpenRecordByCommand(cmd)
@@ -584,7 +596,7 @@ Partial Public MustInherit Class BaseBusinessClass
         Dim deleteResult As IMethodResult = New MethodResult
 
         ' Non-Proxy clients hand the whole delete to the data provider.
-        If mSysArgs.ClientType <> ISystemArguments.ClientTypeIndex.Proxy Then
+        If mSysArgs.ClientType <> ISystemArguments.ClientTypeIndex.Windows Then
             deleteResult = New MethodResult
             If mSysArgs.DalvaVanProvider.DeleteRecordsByIds(Me, ignoreWarnings, ids, allowEnforcedDelete, deleteResult.ErrorMessage) Then
                 deleteResult.Result = IMethodResult.MethodResultStatus.Good
@@ -933,7 +945,7 @@ Partial Public MustInherit Class BaseBusinessClass
 
 
     End Function
-    Private Const SQL_RecordCount As String = "SELECT COUNT(*) As Tally FROM "
+    Protected Const SQL_RecordCount As String = "SELECT COUNT(*) As Tally FROM "
 
     Protected Overridable Function GetIdByCode(Of T)(value As String) As T
         Dim selectIdSQL As String = "SELECT " & ValueMember & " FROM " & TableName
@@ -1025,7 +1037,7 @@ Partial Public MustInherit Class BaseBusinessClass
                 ' into one value per key field.
                 Dim parser As New FieldNameValueParser(CType(excludeKeyValue, String))
                 For Each keyFieldName In PrimaryKeyFieldNames
-                    mDb.AddInParameter(oCmd, "@PK_" & keyFieldName, DbType.Object, parser.Item(keyFieldName))
+                    mDb.AddInParameter(oCmd, "@PK_" & keyFieldName, DbType.Object, parser(keyFieldName))
                 Next
             Else
                 mDb.AddInParameter(oCmd, "@ExcludeKey", DbType.Object, excludeKeyValue)
@@ -1194,7 +1206,7 @@ Partial Public MustInherit Class BaseBusinessClass
 
 #Region "RadAuditableProperties"
 
-    Public Overridable Function GetListOfAuditChanges(recordId As Object, eAuditAction As IRadAudit.AuditAction) As List(Of Audit) Implements IRadAuditableBusinessObject.GetListOfAuditChanges
+    Public Overridable Function GetListOfAuditChanges(recordId As Object, eAuditAction As IRadAudit.AuditAction) As List(Of Audit)
         Return Audit.ListAsAuditsByObjectTypeActionTypeObjectId(GetTypeName(), eAuditAction, PrimaryKeyFieldName, recordId)
     End Function
 
@@ -1343,12 +1355,12 @@ Partial Public MustInherit Class BaseBusinessClass
 
         ' Only Proxy clients get a database here, and their arguments must implement
         ' IDalvaVanbase. The direct SQL paths need mDb.
-        If sysArgs.ClientType = ISystemArguments.ClientTypeIndex.Proxy Then
+        If sysArgs.ClientType = ISystemArguments.ClientTypeIndex.Windows Then
             mDb = DirectCast(mSysArgs, IDalvaVanbase).Db
         End If
         mDbTransaction = transaction
     End Sub
-    Public Overridable ReadOnly Property GenericUIEnabled() As Boolean
+    Public Overridable ReadOnly Property GenericUIEnabled() As Boolean Implements IDataObject.GenericUIEnabled
         Get
             Return False
         End Get
@@ -1438,7 +1450,7 @@ Partial Public MustInherit Class BaseBusinessClass
     End Function
 
 
-    Public Overridable Sub BeforeAuditColumnWrite(e As BeforeAuditColumnWriteArguments)
+    Public Overridable Sub BeforeAuditColumnWrite(e As BeforeAuditColumnWriteArguments) Implements IRadAuditableBusinessObject.BeforeAuditColumnWrite
 
     End Sub
 

@@ -59,7 +59,7 @@ Public MustInherit Class BaseDapperBusinessObject(Of TKey, TModel As BaseDapperE
     ''' Executes a select query against dataset, stuff list into objects in read-only list
     ''' </summary>
     ''' <returns>Sorted List of Objects</returns>
-    Public MustOverride Function FetchListForComboControl(fargs As IDapperFilterArguments) As IEnumerable(Of Object)
+    Public MustOverride Function FetchListForComboControl(fargs As IDapperFilterArguments) As IEnumerable(Of Object) Implements IDapperBusinessObject.FetchListForComboControl
 
 #End Region
 
@@ -67,7 +67,7 @@ Public MustInherit Class BaseDapperBusinessObject(Of TKey, TModel As BaseDapperE
 
     Public Property SysArgs As ISystemArguments Implements IDapperBusinessObject.SysArgs
 
-    Private Property DbTransaction As DbTransaction Implements IDapperBusinessObject.DbTransaction
+    Protected Property DbTransaction As DbTransaction Implements IDapperBusinessObject.DbTransaction
         Get
             Return _dbTrans
         End Get
@@ -241,7 +241,7 @@ Public MustInherit Class BaseDapperBusinessObject(Of TKey, TModel As BaseDapperE
         SetDefaults(CType(model, TModel))
     End Sub
 
-    Public Overridable Sub PopulateCurrentModelFromQueryModel(qm As IDapperQueryModel)
+    Public Overridable Sub PopulateCurrentModelFromQueryModel(qm As IDapperQueryModel) Implements IDapperBusinessObject.PopulateCurrentModelFromQueryModel
         Me.Model = CType(PopulateModelFromQueryModel(qm), TModel)
     End Sub
 
@@ -693,7 +693,7 @@ Public MustInherit Class BaseDapperBusinessObject(Of TKey, TModel As BaseDapperE
                 Me.Broadcast(IObjectEvents.zalbeRexAction.ssItemDeleted, Me.Model.Id)
             End If
 
-        Catch ex As Data.SqlClient.SqlException
+        Catch ex As Global.System.Data.SqlClient.SqlException
             If ex.ErrorCode = -2146232060 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
@@ -850,7 +850,7 @@ Public MustInherit Class BaseDapperBusinessObject(Of TKey, TModel As BaseDapperE
         Return New BindingList(Of IDapperQueryModel)
     End Function
 
-    Public Overridable Function FetchListForComboControl() As IEnumerable(Of Object)
+    Public Overridable Function FetchListForComboControl() As IEnumerable(Of Object) Implements IDapperBusinessObject.FetchListForComboControl
         Dim fa As IDapperFilterArguments = Me.CreateFilterArguments()
         fa.Add("DeletedDate", Now, ">", "", "")
         Return FetchListForComboControl(fa)

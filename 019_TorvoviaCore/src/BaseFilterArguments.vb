@@ -196,7 +196,7 @@ Imports Torvovia.Interfaces
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Overridable Function GetFilterParametersDescription() As String
+    Public Overridable Function GetFilterParametersDescription() As String Implements IFilterArguments.GetFilterParametersDescription
         Dim description As New StringBuilder
         Dim param As IFilterParameter
 
@@ -451,7 +451,7 @@ Imports Torvovia.Interfaces
     ''' <param name="fromDate"></param>
     ''' <param name="toDate"></param>
     ''' <remarks></remarks>
-    Public Overridable Sub SetDateRange(ByVal tableName As String, ByVal fieldName As String, ByVal fromDate As Date, ByVal toDate As Date)
+    Public Overridable Sub SetDateRange(ByVal tableName As String, ByVal fieldName As String, ByVal fromDate As Date, ByVal toDate As Date) Implements ISupportsDynamicUpdate.SetDateRange
         SetDateRange(tableName, fieldName, fromDate, toDate, "", "")
     End Sub
     Public Overridable Sub SetDateRange(ByVal tableName As String, ByVal fieldName As String, ByVal fromDate As Date, ByVal toDate As Date, ByVal fromDescription As String, ByVal toDescription As String)
@@ -673,7 +673,7 @@ Imports Torvovia.Interfaces
             mDynamicParameters = value
         End Set
     End Property
-    Public Function GetRadPropertyKeyAttribute(propertyName As String) As RadPropertyKey Implements ISupportsDynamicUpdate.GetRadPropertyKeyAttribute
+    Public Function GetRadPropertyKeyAttribute(propertyName As String) As RadPropertyKey
         ' GetProperty returns Nothing for an unknown property name, and
         ' Attribute.GetCustomAttribute throws for a Nothing member. For a known property without
         ' the attribute, the result is Nothing.
@@ -685,7 +685,7 @@ Imports Torvovia.Interfaces
     ''' <param name="radPropertyKey_attribute">The RadPropertyKey defining the field to check.</param>
     ''' <returns>Boolean True or false.</returns>
     ''' <remarks>Does not check the visibility/dockstate of the field.</remarks>
-    Public Function FilterArgumentExistsForRadPropertyKeyAttribute(radPropertyKey_attribute As RadPropertyKey) As Boolean Implements ISupportsDynamicUpdate.FilterArgumentExistsForRadPropertyKeyAttribute
+    Public Function FilterArgumentExistsForRadPropertyKeyAttribute(radPropertyKey_attribute As RadPropertyKey) As Boolean
 
         ' The loop variables are typed FilterParameter and DynamicFilterParameter. An entry of
         ' another implementation throws InvalidCastException.
@@ -1067,7 +1067,7 @@ Imports Torvovia.Interfaces
         Next
     End Sub
 
-    Public Function ToDapperFilterArguments() As DapperFilterArguments Implements ISupportsDynamicUpdate.ToDapperFilterArguments
+    Public Function ToDapperFilterArguments() As DapperFilterArguments
         Return New DapperFilterArguments(Me.ViewOrTableName, Me)
     End Function
 

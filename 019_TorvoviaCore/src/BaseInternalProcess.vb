@@ -44,7 +44,7 @@ Public Class BaseInternalProcess : Implements IRadProcessObject
     End Set
   End Property
 
-  Public Function CalcNextDueAndUpdateLastRun(process As IRadScheduleProcess, broadcastEvents As Boolean) As IMethodResult Implements IRadProcessObject.CalcNextDueAndUpdateLastRun
+  Public Function CalcNextDueAndUpdateLastRun(process As IRadScheduleProcess, broadcastEvents As Boolean) As IMethodResult
     Return ScheduleProcess.CalcNextDueAndUpdateLastRun(mSysArgs, process, broadcastEvents)
   End Function
 

@@ -8,7 +8,7 @@ Imports System.Data.Common
 Imports System.Data.SqlClient
 Imports System.ComponentModel.DataAnnotations
 Imports System.Runtime.Serialization
-Imports Torvovia.Interfaces.IObjectEvents
+Imports zalbeRexAction = Torvovia.Interfaces.IObjectEvents.zalbeRexAction
 Imports System.ComponentModel
 
 ''' <summary>Computer Registry</summary>
@@ -16,6 +16,11 @@ Imports System.ComponentModel
 Public Class ComputerRegistry
     Inherits BaseBusinessClass
     Implements IRadComputerRegistry
+#Region "Class Constants"
+    Public Const ClassNameToText As String = "Computer Registry"
+    Private Const LIST_SQL As String = "SELECT ComputerRegistryID, ComputerName AS [Computer Name], BranchName AS [Branch Name], KeyName AS [Key Name], KeyValue AS [Key Value], XMLValue AS [XML Value] FROM [Core].[ComputerRegistry]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY BranchName"
+#End Region
 
 #Region "Common Constants"
     Public Const TABLE_NAME As String = "ComputerRegistry"
@@ -1050,7 +1055,7 @@ Public Class ComputerRegistry
         Return OpenRecordByComputerNameBranchNameKeyName(computerName, branchName, keyName)
     End Function
 
-    Function GetValue(ComputerName As String, BranchName As String, KeyName As String, szDefault As String) As String
+    Function GetValue(ComputerName As String, BranchName As String, KeyName As String, szDefault As String) As String Implements IRadComputerRegistry.GetValue
 
         ' Any status other than OK, including an error, returns szDefault, not just a missing
         ' record.
@@ -1103,7 +1108,7 @@ Public Class ComputerRegistry
     ''' <param name="KeyName">Key Name to search for.</param>
     ''' <param name="DefaultValue">If Computer Registry record does not exist, return this as the default value.</param>
     ''' <returns>An integer.</returns>
-    Public Function GetInt32(ByVal ComputerName As String, ByVal BranchName As String, ByVal KeyName As String, ByVal DefaultValue As Integer) As Integer
+    Public Function GetInt32(ByVal ComputerName As String, ByVal BranchName As String, ByVal KeyName As String, ByVal DefaultValue As Integer) As Integer Implements IRadComputerRegistry.GetInt32
 
         If OpenRecordByComputerNameBranchNameKeyName(ComputerName, BranchName, KeyName).Result = IMethodResult.MethodResultStatus.OK Then
             ' CInt throws on text that is not numeric, and this is not caught. Fractions round to
@@ -1115,7 +1120,7 @@ Public Class ComputerRegistry
 
     End Function
 
-    Function GetDouble(ComputerName As String, BranchName As String, KeyName As String, DefaultValue As Double) As Double
+    Function GetDouble(ComputerName As String, BranchName As String, KeyName As String, DefaultValue As Double) As Double Implements IRadComputerRegistry.GetDouble
 
         If OpenRecordByComputerNameBranchNameKeyName(ComputerName, BranchName, KeyName).Result = IMethodResult.MethodResultStatus.OK Then
             ' CDbl parses with the current culture, as Value.ToString in SetDouble writes with it.
@@ -1128,7 +1133,7 @@ Public Class ComputerRegistry
 
     End Function
 
-    Public Sub SetValue(ComputerName As String, BranchName As String, KeyName As String, Value As String)
+    Public Sub SetValue(ComputerName As String, BranchName As String, KeyName As String, Value As String) Implements IRadComputerRegistry.SetValue
 
         ' Only ComputerName is checked here. An empty BranchName or KeyName is caught by
         ' ValidateRecord at save, which makes SaveRecord fail and this method throw.
@@ -1161,20 +1166,20 @@ Public Class ComputerRegistry
         End If
 
     End Sub
-    Public Sub SetInt32(ByVal ComputerName As String, ByVal BranchName As String, ByVal KeyName As String, ByVal Value As Integer)
+    Public Sub SetInt32(ByVal ComputerName As String, ByVal BranchName As String, ByVal KeyName As String, ByVal Value As Integer) Implements IRadComputerRegistry.SetInt32
 
         ' The integer is stored as text in KeyValue and read back with GetInt32.
         SetValue(ComputerName, BranchName, KeyName, Value.ToString)
 
     End Sub
 
-    Public Sub SetDouble(ByVal ComputerName As String, ByVal BranchName As String, ByVal KeyName As String, ByVal Value As Double)
+    Public Sub SetDouble(ByVal ComputerName As String, ByVal BranchName As String, ByVal KeyName As String, ByVal Value As Double) Implements IRadComputerRegistry.SetDouble
 
         SetValue(ComputerName, BranchName, KeyName, Value.ToString)
 
     End Sub
 
-    Public Function GetText(ByVal ComputerName As String, ByVal BranchName As String, ByVal KeyName As String) As String
+    Public Function GetText(ByVal ComputerName As String, ByVal BranchName As String, ByVal KeyName As String) As String Implements IRadComputerRegistry.GetText
 
         ' Both a missing record and an empty XMLValue give "".
         If OpenRecordByComputerNameBranchNameKeyName(ComputerName, BranchName, KeyName).Result = IMethodResult.MethodResultStatus.OK Then
@@ -1185,7 +1190,7 @@ Public Class ComputerRegistry
 
     End Function
 
-    Public Sub SetText(ByVal ComputerName As String, ByVal BranchName As String, ByVal KeyName As String, ByVal szXMLValue As String)
+    Public Sub SetText(ByVal ComputerName As String, ByVal BranchName As String, ByVal KeyName As String, ByVal szXMLValue As String) Implements IRadComputerRegistry.SetText
 
         ' Unlike SetValue, this does not check ComputerName up front; an empty name is rejected by
         ' ValidateRecord during the save.
@@ -1212,7 +1217,7 @@ Public Class ComputerRegistry
 
     End Sub
 
-    Public Function GetBool(ByVal ComputerName As String, ByVal BranchName As String, ByVal KeyName As String, ByVal bDefault As Boolean) As Boolean
+    Public Function GetBool(ByVal ComputerName As String, ByVal BranchName As String, ByVal KeyName As String, ByVal bDefault As Boolean) As Boolean Implements IRadComputerRegistry.GetBool
 
         If OpenRecordByComputerNameBranchNameKeyName(ComputerName, BranchName, KeyName).Result = IMethodResult.MethodResultStatus.OK Then
             ' SetBool stores "True" or "False", which CBool reads back. A numeric string also
@@ -1224,7 +1229,7 @@ Public Class ComputerRegistry
 
     End Function
 
-    Public Sub SetBool(ByVal ComputerName As String, ByVal szBranchName As String, ByVal szKeyName As String, ByVal Value As Boolean)
+    Public Sub SetBool(ByVal ComputerName As String, ByVal szBranchName As String, ByVal szKeyName As String, ByVal Value As Boolean) Implements IRadComputerRegistry.SetBool
 
         SetValue(ComputerName, szBranchName, szKeyName, Value.ToString)
 
@@ -1336,6 +1341,12 @@ Public Class ComputerRegistry
 #End Region
 
     Partial Public Class FieldNames
+        Public Const ComputerName As String = "ComputerName"
+        Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+        Public Const CreatedDateTime As String = "CreatedDateTime"
+        Public Const KeyName As String = "KeyName"
+        Public Const KeyValue As String = "KeyValue"
+        Public Const XMLValue As String = "XMLValue"
 
 
         Public Shared Function ToArray() As String()

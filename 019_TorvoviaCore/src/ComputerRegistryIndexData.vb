@@ -1,6 +1,7 @@
 Imports Torvovia.Core.Helpers
 
 Partial Public Class ComputerRegistryIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of ComputerRegistry)
 
     ''' <summary>
     ''' The query is only stored here. The paged list is built from it when PaginatedList is read.

@@ -34,5 +34,5 @@ Public Class CoreAppSettings
     ''' <summary>
     ''' Not part of ISeltaRenAppSettings, so it is reachable only through this class.
     ''' </summary>
-    Public Property LDAPAuthenticationEnabled As Boolean
+    Public Property LDAPAuthenticationEnabled As Boolean Implements ISeltaRenAppSettings.LDAPAuthenticationEnabled
 End Class

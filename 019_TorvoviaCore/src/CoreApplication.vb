@@ -19,6 +19,10 @@ Imports Torvovia.Core.Translation
 <DataContract>
 Partial Public Class CoreApplication
     Implements ISeltaRenApplication, IExtensibleDataObject
+    Private _AppRegistry As AppRegistry
+    Private mAppRegistry As AppRegistry
+    Private mAppUser As AppUser
+    Private mComputerRegistry As ComputerRegistry
 
 	''' <summary>
 	''' These must match embedded resource names in this assembly exactly. See
@@ -69,7 +73,7 @@ Partial Public Class CoreApplication
 
     Private mConnectionStringSettingName As String
 
-    Public ReadOnly Property GetConnectionStringSettingName As String
+    Public ReadOnly Property GetConnectionStringSettingName As String Implements ISeltaRenApplication.GetConnectionStringSettingName
         Get
             Return mConnectionStringSettingName
         End Get
@@ -435,7 +439,7 @@ Partial Public Class CoreApplication
         End With
     End Sub
 
-	Public Sub CachedSettingsRefresh()
+	Public Sub CachedSettingsRefresh() Implements ISeltaRenApplication.CachedSettingsRefresh
 		With CType(Me.ApplicationRegistry, AppRegistry)
 			_CoreAppSettings.SecurityEnabled = .SecurityEnabled
 			_CoreAppSettings.IsAuditing = .AuditingEnabled
@@ -520,7 +524,7 @@ Partial Public Class CoreApplication
         Return _AuditActionIdsToBeRecorded.Contains(sKey)
     End Function
 
-    Public Function GetPrimaryConnectionName(ExeFileNameForConfig As String) As String
+    Public Function GetPrimaryConnectionName(ExeFileNameForConfig As String) As String Implements ISeltaRenApplication.GetPrimaryConnectionName
         Dim Config As System.Configuration.Configuration = ConfigurationManager.OpenExeConfiguration(ExeFileNameForConfig)
 
         ' A config file without a dataConfiguration section yields "" rather than an exception.
@@ -556,7 +560,7 @@ Partial Public Class CoreApplication
         End If
     End Function
 
-    Public Function GetListOfConnectionNames(exeFileName As String, showHidden As Boolean) As List(Of String)
+    Public Function GetListOfConnectionNames(exeFileName As String, showHidden As Boolean) As List(Of String) Implements ISeltaRenApplication.GetListOfConnectionNames
         ' Makes sure the file exists before OpenExeConfiguration reads it. The return value is not
         ' needed here.
         ConfigFileCreatedBecauseNoneExisted(exeFileName)
@@ -578,7 +582,7 @@ Partial Public Class CoreApplication
         Return Result
     End Function
 
-    Public Function ConnectionIsValid(ConnectionStringSettingName As String) As Boolean
+    Public Function ConnectionIsValid(ConnectionStringSettingName As String) As Boolean Implements ISeltaRenApplication.ConnectionIsValid
         Try
             ' The setting name is resolved through the running application's own configuration,
             ' not a config path passed elsewhere. Any failure, including a missing name, returns
@@ -594,7 +598,7 @@ Partial Public Class CoreApplication
         End Try
     End Function
 
-    Public Function SaveConnectionStringToConfigFile(ConfigFilePath As String, ConnectionStringSettingName As String, ConnectionString As String, encryptConnectionString As Boolean) As Boolean
+    Public Function SaveConnectionStringToConfigFile(ConfigFilePath As String, ConnectionStringSettingName As String, ConnectionString As String, encryptConnectionString As Boolean) As Boolean Implements ISeltaRenApplication.SaveConnectionStringToConfigFile
         Dim myAppConfig As New AppConfig(ConfigFilePath, encryptConnectionString)
         myAppConfig.ReadAppConfig()
         myAppConfig.SetConnectionString(ConnectionStringSettingName, ConnectionString)
@@ -675,7 +679,7 @@ Partial Public Class CoreApplication
 
     End Sub
 
-    Public Overridable Function InstallCoreDataStructureIfNoneExists(connectionString As String) As Boolean
+    Public Overridable Function InstallCoreDataStructureIfNoneExists(connectionString As String) As Boolean Implements ISeltaRenApplication.InstallCoreDataStructureIfNoneExists
         Dim db As dalvaVan.Database = New dalvaVan.Sql.SqlDatabase(connectionString)
         If Data.SQLServerClient.TableExists(db, "[Core].[AppUser]") = False Then
             If Not ExecuteResourceSqlScript(db, "", Me.GetType.Assembly, RESOURCE_NAME_NEWDB) Then
@@ -691,7 +695,7 @@ Partial Public Class CoreApplication
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Overridable Function InstallCoreDataStructureIfNoneExists() As Boolean
+    Public Overridable Function InstallCoreDataStructureIfNoneExists() As Boolean Implements ISeltaRenApplication.InstallCoreDataStructureIfNoneExists
         ' Without a database there is nothing to install, so this reports success.
         If mDb Is Nothing Then
             Return True
@@ -1076,7 +1080,7 @@ Partial Public Class CoreApplication
         Return CType(Activator.CreateInstance(Type.GetType(dataObjectName), New Object() {sysArgs}), IDataObject)
     End Function
 
-    Public Sub Walk(obj As Object, inheritingName As String)
+    Public Sub Walk(obj As Object, inheritingName As String) Implements ISeltaRenApplication.Walk
         ObjectWalker.Walk(obj, inheritingName)
     End Sub
 
@@ -1133,7 +1137,7 @@ Partial Public Class CoreApplication
     End Property
 
     Private _Services As ISeltaRenServices
-    Public ReadOnly Property Services As ISeltaRenServices
+    Public ReadOnly Property Services As ISeltaRenServices Implements ISeltaRenApplication.Services
         Get
             If _Services Is Nothing Then
                 ' The services URL is read once, on first access. Later registry changes do not
@@ -1280,7 +1284,7 @@ Partial Public Class CoreApplication
         End If
     End Function
 
-    Public Function AuthenticateUsingLDAP(userName As String, password As String) As Boolean
+    Public Function AuthenticateUsingLDAP(userName As String, password As String) As Boolean Implements ISeltaRenApplication.AuthenticateUsingLDAP
         Dim AuthResult As Boolean
         Call LdapInit()
         ' This validates against the whole domain, not the configured users or groups container.
@@ -1291,7 +1295,7 @@ Partial Public Class CoreApplication
         Return AuthResult
     End Function
 
-    Public Sub CollectLDAPUsersForLDAPGroup(groupSamAccountName As String, ByRef userPrincipals As List(Of Principal), ByRef addedCount As Integer)
+    Public Sub CollectLDAPUsersForLDAPGroup(groupSamAccountName As String, ByRef userPrincipals As List(Of Principal), ByRef addedCount As Integer) Implements ISeltaRenApplication.CollectLDAPUsersForLDAPGroup
 
         Dim cntxt As PrincipalContext = GetDomainPrincipalContext(_LDAPGroupsPath)
         Dim grp As GroupPrincipal = GroupPrincipal.FindByIdentity(cntxt, groupSamAccountName)
@@ -1353,7 +1357,7 @@ Partial Public Class CoreApplication
     Public Function SyncLDAP(writeToLog As Boolean) As String Implements ISeltaRenApplication.SyncLDAP
         Call LdapInit()
 
-        Dim sb As New Text.StringBuilder
+        Dim sb As New Global.System.Text.StringBuilder
         Try
 
 
@@ -1502,7 +1506,7 @@ Partial Public Class CoreApplication
 
     End Function
 
-    Public Function GetAllLDAPUsers() As List(Of UserPrincipal)
+    Public Function GetAllLDAPUsers() As List(Of UserPrincipal) Implements ISeltaRenApplication.GetAllLDAPUsers
         Call LdapInit()
         ' The search is rooted at "ou=Users," followed by the users path, for example
         ' "ou=Users,dc=x,dc=y".
@@ -1518,7 +1522,7 @@ Partial Public Class CoreApplication
         Return list
     End Function
 
-    Public Function GetLDAPUsers() As List(Of UserPrincipal)
+    Public Function GetLDAPUsers() As List(Of UserPrincipal) Implements ISeltaRenApplication.GetLDAPUsers
         Call LdapInit()
         Dim LDAPGroups As New List(Of GroupPrincipal)
         Dim appUserGroups As List(Of AppUserGroup) = New AppUserGroup(mSysArgs).ListAsAppUserGroups
@@ -1557,7 +1561,7 @@ Partial Public Class CoreApplication
 
     End Function
 
-    Public Function GetAllLDAPGroups() As List(Of GroupPrincipal)
+    Public Function GetAllLDAPGroups() As List(Of GroupPrincipal) Implements ISeltaRenApplication.GetAllLDAPGroups
         Dim allGroups As New List(Of GroupPrincipal)
         Call LdapInit()
 
@@ -1574,7 +1578,7 @@ Partial Public Class CoreApplication
         Return allGroups
     End Function
 
-    Public Function GetLDAPGroups(userName As String) As List(Of GroupPrincipal)
+    Public Function GetLDAPGroups(userName As String) As List(Of GroupPrincipal) Implements ISeltaRenApplication.GetLDAPGroups
         Dim allGroups As New List(Of GroupPrincipal)
         Call LdapInit()
         ' An empty user name returns every global group under the groups path instead of one
@@ -1607,7 +1611,7 @@ Partial Public Class CoreApplication
     End Function
 
 
-    Public Function SyncUsersToGroups() As String
+    Public Function SyncUsersToGroups() As String Implements ISeltaRenApplication.SyncUsersToGroups
         Dim MyAppUsers As List(Of AppUser) = New AppUser(mSysArgs).ListAsAppUsersByIsLdapUser(True)
         Dim MyAppUserGroup As New AppUserGroup
         Dim result As IMethodResult

@@ -5,11 +5,17 @@ Imports System.Runtime.Serialization
 Imports System.Text
 Imports Microsoft.Practices.EnterpriseLibrary.Data
 Imports System.Data.SqlClient
-Imports Torvovia.Interfaces.IMethodResult
 
 <DataContract()>
 Partial Public Class CriteriaMethod
     Inherits BaseBusinessClass
+#Region "Class Constants"
+    Public Const ClassNameToText As String = "Criteria Method"
+    Public Const TABLE_NAME As String = "[Core].[CriteriaMethod]"
+    Public Const DISPLAY_FIELDNAME As String = "CriteriaMethodName"
+    Private Const LIST_SQL As String = "SELECT CriteriaMethodId, CriteriaMethodName AS [Criteria Method Name] FROM [Core].[CriteriaMethod]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY CriteriaMethodName"
+#End Region
 
     Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
         Return New CriteriaMethod.FilterArguments()
@@ -911,7 +917,7 @@ Partial Public Class CriteriaMethod
         MyBase.new()
     End Sub
 
-    Public Overloads Sub New(ByVal sysArgs As ISystemArguments)
+    Public Sub New(ByVal sysArgs As ISystemArguments)
         NewCommon(sysArgs, Nothing)
     End Sub
 
@@ -920,7 +926,7 @@ Partial Public Class CriteriaMethod
         MyBase.New(transaction)
     End Sub
 
-    Public Overloads Sub New(ByVal sysArgs As ISystemArguments, ByVal transaction As DbTransaction)
+    Public Sub New(ByVal sysArgs As ISystemArguments, ByVal transaction As DbTransaction)
         NewCommon(sysArgs, transaction)
     End Sub
 

@@ -18,14 +18,14 @@ Public Class DapperFilterArguments
         Public Property Value As Object
     End Class
 
-    Public ReadOnly Property Count() As Integer
+    Public ReadOnly Property Count() As Integer Implements IDapperFilterArguments.Count
         Get
             Return _items.Count
         End Get
     End Property
 
 
-    Public Property TableName As String
+    Public Property TableName As String Implements IDapperFilterArguments.TableName
 
     Public Const RANGE_FROM_SUFFIX = "_From"
     Public Const RANGE_TO_SUFFIX = "_To"
@@ -52,7 +52,7 @@ Public Class DapperFilterArguments
 
     End Sub
 
-    Public Sub Add(ByVal fieldName As String, value As Object, Optional logicalOperator As String = "=", Optional paramAlias As String = "", Optional tableName As String = "")
+    Public Sub Add(ByVal fieldName As String, value As Object, Optional logicalOperator As String = "=", Optional paramAlias As String = "", Optional tableName As String = "") Implements IDapperFilterArguments.Add
         If String.IsNullOrEmpty(paramAlias) Then
             paramAlias = fieldName
         End If
@@ -87,7 +87,7 @@ Public Class DapperFilterArguments
         Return CreateToParameterName(fieldName)
     End Function
 
-    Public Sub SetDateRange(tableName As String, fieldName As String, fromDate As Date, toDate As Date)
+    Public Sub SetDateRange(tableName As String, fieldName As String, fromDate As Date, toDate As Date) Implements ISupportsDynamicUpdate.SetDateRange
         SetDateRange(fieldName, fromDate, toDate)
     End Sub
     ''' <summary>
@@ -100,7 +100,7 @@ Public Class DapperFilterArguments
         Add(fieldName, fromDate, ">=", fromFieldName)
         Add(fieldName, toDate, "<=", toFieldName)
     End Sub
-    Public Sub Clear()
+    Public Sub Clear() Implements IDapperFilterArguments.Clear
         _items.Clear()
     End Sub
 
@@ -108,12 +108,12 @@ Public Class DapperFilterArguments
     ''' This works like SetDateRange, but the keys have no underscore: OrderDateFrom and
     ''' OrderDateTo. Calling both on one field stores four separate conditions.
     ''' </summary>
-    Public Sub AddDateRange(fieldName As String, fromDate As Date, toDate As Date)
+    Public Sub AddDateRange(fieldName As String, fromDate As Date, toDate As Date) Implements IDapperFilterArguments.AddDateRange
         Add(fieldName, fromDate, ">=", $"{fieldName}From")
         Add(fieldName, toDate, "<=", $"{fieldName}To")
     End Sub
 
-    Public Overrides Function ToString() As String
+    Public Overrides Function ToString() As String Implements IDapperFilterArguments.ToString
         Dim whereClause As String = ""
         Dim SB As New StringBuilder
         ' Every term is qualified with Me.TableName. The per-item TableName is read only by
@@ -148,7 +148,7 @@ Public Class DapperFilterArguments
         Return ToString()
     End Function
 
-    Public Function BuildParameters() As Dapper.DynamicParameters
+    Public Function BuildParameters() As Dapper.DynamicParameters Implements IDapperFilterArguments.BuildParameters
         Dim result = New Dapper.DynamicParameters
         For Each item In _items
             ' Parameter names equal the dictionary keys, so they match the @names that ToString
@@ -158,7 +158,7 @@ Public Class DapperFilterArguments
         Return result
     End Function
 
-    Public Function ConvertToFilterArguments() As Interfaces.IFilterArguments
+    Public Function ConvertToFilterArguments() As Interfaces.IFilterArguments Implements IDapperFilterArguments.ConvertToFilterArguments
         Dim result As New FilterArguments
         For Each item In _items
             Dim dbType = Util.GetDbType(item.Value.Value.GetType)
@@ -169,15 +169,15 @@ Public Class DapperFilterArguments
         Return result
     End Function
 
-    Public Function GetUIControlData(standardGapBetweenControlsInPixels As Integer, onlyListFilters As Boolean) As Microsoft.VisualBasic.Collection
+    Public Function GetUIControlData(standardGapBetweenControlsInPixels As Integer, onlyListFilters As Boolean) As Microsoft.VisualBasic.Collection Implements IWelteLix.GetUIControlData
         Throw New NotImplementedException()
     End Function
 
-    Public Function GetFetchListForComboControlForProperty(propertyName As String, addItem As Interfaces.Constants.addItemIndex) As DataTable
+    Public Function GetFetchListForComboControlForProperty(propertyName As String, addItem As Interfaces.Constants.addItemIndex) As DataTable Implements IWelteLix.GetFetchListForComboControlForProperty
         Throw New NotImplementedException()
     End Function
 
-    Public Function GetPropertyValue(key As String, defaultValue As Object) As Object
+    Public Function GetPropertyValue(key As String, defaultValue As Object) As Object Implements IWelteLix.GetPropertyValue
         Dim v As Object
         If _items.ContainsKey(key) Then
             v = _items(key).Value
@@ -187,7 +187,7 @@ Public Class DapperFilterArguments
         Return v
     End Function
 
-    Public Sub SetPropertyValue(key As String, value As Object)
+    Public Sub SetPropertyValue(key As String, value As Object) Implements IWelteLix.SetPropertyValue
         ' Unlike GetPropertyValue, a missing key throws here, so this can only change filters that
         ' already exist.
         If Not _items.ContainsKey(key) Then
@@ -201,7 +201,7 @@ Public Class DapperFilterArguments
         Return _items.ContainsKey(key)
     End Function
 
-    Public Function PropertyIsReadOnly(propertyName As String) As Boolean
+    Public Function PropertyIsReadOnly(propertyName As String) As Boolean Implements IWelteLix.PropertyIsReadOnly
         Throw New NotImplementedException()
     End Function
 
@@ -228,8 +228,8 @@ Public Class DapperFilterArguments
         End Get
     End Property
 
-    Public Property AddItem As Interfaces.Constants.addItemIndex
-    Public Property MaxRecordCount As Integer
+    Public Property AddItem As Interfaces.Constants.addItemIndex Implements IDapperFilterArguments.AddItem
+    Public Property MaxRecordCount As Integer Implements IDapperFilterArguments.MaxRecordCount
 
 #Region "IDynamic Filters"
     Protected Overridable Function HasDynamicParameter(fieldName As String) As Boolean

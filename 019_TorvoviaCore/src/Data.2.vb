@@ -823,7 +823,7 @@ Partial Public NotInheritable Class Data
 
         ' This True and the True passed below keep the numbered names in the where text in step
         ' with the parameters attached to the command.
-        Dim where As String = CreateWhereFromArrayList(filterParameters, , True)
+        Dim where As String = CreateWhereFromArrayList(filterParameters, "AND", True)
 
         Return CreateCommand(db,
                              dbTrans,

@@ -318,7 +318,7 @@ Partial Public NotInheritable Class Data
     Dim xmlTextSerializer As System.Xml.Serialization.XmlSerializer = New System.Xml.Serialization.XmlSerializer(ObjType, TargetNamespace)
 
     Dim strmWriter As New System.IO.MemoryStream
-    Dim xmlWriter As New Xml.XmlTextWriter(strmWriter, System.Text.Encoding.UTF8)
+    Dim xmlWriter As New Global.System.Xml.XmlTextWriter(strmWriter, System.Text.Encoding.UTF8)
     xmlWriter.Namespaces = True
 
     xmlTextSerializer.Serialize(xmlWriter, Obj, GetNamespaces)

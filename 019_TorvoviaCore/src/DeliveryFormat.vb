@@ -12,6 +12,13 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 <DataContract()> _
 Partial Public Class DeliveryFormat
     Inherits BaseBusinessClass
+#Region "Class Constants"
+    Public Const ClassNameToText As String = "Delivery Format"
+    Public Const TABLE_NAME As String = "[Core].[DeliveryFormat]"
+    Public Const DISPLAY_FIELDNAME As String = "DeliveryFormatDescription"
+    Private Const LIST_SQL As String = "SELECT DeliveryFormatId, DeliveryFormatCode AS [Delivery Format Code], DeliveryFormatDescription AS [Delivery Format Description] FROM [Core].[DeliveryFormat]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY DeliveryFormatDescription"
+#End Region
 
 
 #Region "Class Specific Code"

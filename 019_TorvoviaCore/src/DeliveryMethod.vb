@@ -16,6 +16,14 @@ Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatu
 <DataContract()>
 Partial Public Class DeliveryMethod
 	Inherits BaseBusinessClass
+    Private mDeliveryMethodMode As DeliveryMethodMode
+#Region "Class Constants"
+	Public Const ClassNameToText As String = "Delivery Method"
+	Public Const TABLE_NAME As String = "[Core].[DeliveryMethod]"
+	Public Const DISPLAY_FIELDNAME As String = "DeliveryMethodDescription"
+	Private Const LIST_SQL As String = "SELECT DeliveryMethodId, DeliveryMethodCode AS [Delivery Method Code], DeliveryMethodDescription AS [Delivery Method Description], DeliveryMethodModeId AS [Delivery Method Mode Id] FROM [Core].[DeliveryMethod]"
+	Private Const LIST_SQL_ORDER_BY As String = " ORDER BY DeliveryMethodDescription"
+#End Region
 
 	Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
 		Return New DeliveryMethod.FilterArguments()
@@ -1368,6 +1376,11 @@ Partial Public Class DeliveryMethod
 #End Region
 
 	Partial Public Class FieldNames
+		Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+		Public Const CreatedDateTime As String = "CreatedDateTime"
+		Public Const DeletedDate As String = "DeletedDate"
+		Public Const DeliveryMethodCode As String = "DeliveryMethodCode"
+		Public Const DeliveryMethodModeId As String = "DeliveryMethodModeId"
 		Public Shared Function ToArray() As String()
 			Return {"DeliveryMethodId", DeliveryMethodCode, "DeliveryMethodDescription", DeliveryMethodModeId, DeletedDate, CreatedDateTime, ConcurTimeStamp}
 		End Function

@@ -10,6 +10,13 @@ Imports Torvovia.Interfaces
 <DataContractAttribute()>
 Public Class DeliveryMethodMode
     Inherits BaseBusinessClass
+#Region "Class Constants"
+    Public Shared ReadOnly Property ClassNameToText As String = "Delivery Method Mode"
+    Public Const TABLE_NAME As String = "[Core].[DeliveryMethodMode]"
+    Public Const DISPLAY_FIELDNAME As String = "DeliveryMethodModeName"
+    Private Const LIST_SQL As String = "SELECT DeliveryMethodModeId, DeliveryMethodModeName AS [Delivery Method Mode Name] FROM [Core].[DeliveryMethodMode]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY DeliveryMethodModeName"
+#End Region
 
 
 #Region "Inheritables Specific to this Class"

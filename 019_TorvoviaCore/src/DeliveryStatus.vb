@@ -9,6 +9,13 @@ Imports System.Runtime.Serialization
 <DataContract()>
 Partial Public Class DeliveryStatus
 	Inherits Torvovia.Core.BaseBusinessClass
+#Region "Class Constants"
+	Public Const ClassNameToText As String = "Delivery Status"
+	Public Const TABLE_NAME As String = "[Core].[DeliveryStatus]"
+	Public Const DISPLAY_FIELDNAME As String = "DeliveryStatusCode"
+	Private Const LIST_SQL As String = "SELECT DeliveryStatusId, DeliveryStatusCode AS [Delivery Status Code] FROM [Core].[DeliveryStatus]"
+	Private Const LIST_SQL_ORDER_BY As String = " ORDER BY DeliveryStatusCode"
+#End Region
 
 	Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
 		Return New DeliveryStatus.FilterArguments
@@ -1310,6 +1317,10 @@ Partial Public Class DeliveryStatus
 	End Class
 
 	Partial Public Class FieldNames
+		Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+		Public Const CreatedDateTime As String = "CreatedDateTime"
+		Public Const DeletedDate As String = "DeletedDate"
+		Public Const DeliveryStatusCode As String = "DeliveryStatusCode"
 		Public Shared Function ToArray() As String()
 			Return New String() {"DeliveryStatusId", DeliveryStatusCode, _
 				"DeliveryStatusDescription", DeletedDate, CreatedDateTime, _

@@ -2,6 +2,7 @@ Imports System.ComponentModel
 Imports System.ComponentModel.DataAnnotations
 
 Partial Public Class DeliveryStatusIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of DeliveryStatus)
 
     ''' <summary>
     ''' Only stores the query. Paging happens when PaginatedList is read.

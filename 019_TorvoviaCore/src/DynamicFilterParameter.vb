@@ -38,7 +38,7 @@ Public Class DynamicFilterParameter
     ''' Falls back to FieldName while no name is stored; setting an empty string restores that
     ''' fallback.
     ''' </summary>
-    Public Overrides Property ParameterName As String 
+    Public Overrides Property ParameterName As String  Implements IDynamicFilterParameter.ParameterName
         Get
             If String.IsNullOrEmpty(_ParameterName) Then
                 Return FieldName

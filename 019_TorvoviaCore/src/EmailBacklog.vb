@@ -15,6 +15,13 @@ Imports Torvovia.Interfaces
 <DataContract()> _
 Partial Public Class EmailBacklog
     Inherits Torvovia.Core.BaseBusinessClass
+#Region "Class Constants"
+    Public Const ClassNameToText As String = "Email Backlog"
+    Public Const TABLE_NAME As String = "[Core].[EmailBacklog]"
+    Public Const DISPLAY_FIELDNAME As String = "DateEmailed"
+    Private Const LIST_SQL As String = "SELECT EmailBacklogId, DateEmailed AS [Date Emailed], FromAddress AS [From Address], ToAddress AS [To Address], Subject AS [Subject], Body AS [Body], EmailBacklogStatus AS [Email Backlog Status], CcAddress AS [Cc Address], BccAddress AS [Bcc Address], BodyIsHtml AS [Body Is Html], SendResult AS [Send Result] FROM [Core].[EmailBacklog]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY DateEmailed"
+#End Region
 
 #Region "FilterArguments Class"
     ''' <summary>

@@ -11,6 +11,13 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 <DataContract()>
 Partial Public Class EmailBacklogAttachment
 Inherits BaseBusinessClass
+#Region "Class Constants"
+    Public Const ClassNameToText As String = "Email Backlog Attachment"
+Public Const TABLE_NAME As String = "[Core].[EmailBacklogAttachment]"
+Public Const DISPLAY_FIELDNAME As String = "EmailBacklogId"
+Private Const LIST_SQL As String = "SELECT EmailBacklogAttachmentId, EmailBacklogId AS [Email Backlog Id], AttachmentPath AS [Attachment Path] FROM [Core].[EmailBacklogAttachment]"
+Private Const LIST_SQL_ORDER_BY As String = " ORDER BY EmailBacklogId"
+#End Region
 
 #Region "Public Methods"
 

@@ -10,6 +10,14 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 <DataContract()> _
 Partial Public Class ErrorLog
     Inherits BaseBusinessClass
+    Private mAppUser As AppUser
+#Region "Class Constants"
+    Public Const ClassNameToText As String = "Error Log"
+    Public Const TABLE_NAME As String = "[Core].[ErrorLog]"
+    Public Const DISPLAY_FIELDNAME As String = "MachineName"
+    Private Const LIST_SQL As String = "SELECT ErrorLogId, ErrorTime AS [Error Time], AppUserId AS [App User Id], UserName AS [User Name], MachineName AS [Machine Name], ApplicationVersion AS [Application Version], ExceptionType AS [Exception Type], ErrorMessage AS [Error Message], StackTraceText AS [Stack Trace Text], Submitted AS [Submitted] FROM [Core].[ErrorLog]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY MachineName"
+#End Region
 
     ''' <summary>
     ''' Maps a property to its table column for filter expressions. ID maps to ErrorLogId, and
@@ -1283,6 +1291,15 @@ Partial Public Class ErrorLog
     End Class
 
     Partial Public Class FieldNames
+        Public Const AppUserId As String = "AppUserId"
+        Public Const ApplicationVersion As String = "ApplicationVersion"
+        Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+        Public Const ErrorMessage As String = "ErrorMessage"
+        Public Const ErrorTime As String = "ErrorTime"
+        Public Const ExceptionType As String = "ExceptionType"
+        Public Const StackTraceText As String = "StackTraceText"
+        Public Const Submitted As String = "Submitted"
+        Public Const UserName As String = "UserName"
 
         Public Shared Function ToArray() As String()
             Return New String() {"ErrorLogId", ErrorTime, AppUserId, UserName, "MachineName", ApplicationVersion, ExceptionType, ErrorMessage, StackTraceText, Submitted, ConcurTimeStamp}

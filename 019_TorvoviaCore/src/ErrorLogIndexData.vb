@@ -2,6 +2,7 @@ Imports System.ComponentModel
 Imports Torvovia.Core.Helpers
 
 Partial Public Class ErrorLogIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of ErrorLog)
 
     Public Sub SetData(ByVal queryableItems As IQueryable(Of ErrorLog))
         _queryableItems = queryableItems

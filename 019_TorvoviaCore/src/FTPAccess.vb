@@ -1,4 +1,11 @@
 Partial Public Class FtpAccess : Inherits WelteLix.BaseBusinessClass
+#Region "Class Constants"
+    Public Const TABLE_NAME As String = "[Core].[FTPAccess]"
+    Public Const PRIMARY_KEY_FIELDNAME As String = "FTPAccessId"
+    Public Const DISPLAY_FIELDNAME As String = "FTPAddress"
+    Private Const LIST_SQL As String = "SELECT FTPAccessId, FTPAccessDirectionId AS [FTP Access Direction Id], FTPAddress AS [FTP Address], Active AS [Active], FTPUsername AS [FTP Username], FTPPassword AS [FTP Password], FTPWildCardFetch AS [FTP Wild Card Fetch], SourceOrDestinationFolder AS [Source Or Destination Folder], RepeatEveryNDays AS [Repeat Every N Days], RepeatEveryNHours AS [Repeat Every N Hours], RepeatEveryNMinutes AS [Repeat Every N Minutes], LastSendOrReceive AS [Last Send Or Receive], NextRun AS [Next Run] FROM [Core].[FTPAccess]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY FTPAddress"
+#End Region
 
     Dim mFtpAccessDirection As FtpAccessDirection
 
@@ -924,7 +931,7 @@ Partial Public Class FtpAccess : Inherits WelteLix.BaseBusinessClass
         Return Me.GetType.Name
     End Function
 
-    Public Sub New(ByVal sysArgs As Interfaces.ISystemArguments, ByRef dbTrans As Common.DbTransaction)
+    Public Sub New(ByVal sysArgs As Interfaces.ISystemArguments, Optional ByRef dbTrans As Common.DbTransaction = Nothing)
         MyBase.New(sysArgs, dbTrans)
     End Sub
 

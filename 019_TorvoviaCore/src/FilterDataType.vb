@@ -11,6 +11,13 @@ Imports Torvovia.Interfaces
 <DataContract()>
 Partial Public Class FilterDataType
     Inherits BaseBusinessClass
+#Region "Class Constants"
+    Public Const ClassNameToText As String = "Filter Data Type"
+    Public Const TABLE_NAME As String = "[Core].[FilterDataType]"
+    Public Const DISPLAY_FIELDNAME As String = "FilterDataTypeName"
+    Private Const LIST_SQL As String = "SELECT FilterDataTypeId, FilterDataTypeName AS [Filter Data Type Name] FROM [Core].[FilterDataType]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY FilterDataTypeName"
+#End Region
 
     Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
         Return New FilterDataType.FilterArguments

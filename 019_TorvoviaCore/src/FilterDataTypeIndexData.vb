@@ -2,6 +2,7 @@ Imports System.ComponentModel
 Imports System.ComponentModel.DataAnnotations
 
 Partial Public Class FilterDataTypeIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of FilterDataType)
 
     Public Sub SetData(queryableItems As IQueryable(Of FilterDataType))
         _queryableItems = queryableItems

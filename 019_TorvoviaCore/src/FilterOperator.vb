@@ -9,6 +9,15 @@ Imports Torvovia.Interfaces
 <DataContract()> _
 Partial Public Class FilterOperator
     Inherits BaseBusinessClass
+#Region "Class Constants"
+    Public Const FIELD_NAME_ID As String = "FilterOperatorId"
+    Public Const FIELD_NAME_CONCUR_TS As String = "ConcurTimeStamp"
+    Public Const ClassNameToText As String = "Filter Operator"
+    Public Const TABLE_NAME As String = "[Core].[FilterOperator]"
+    Public Const DISPLAY_FIELDNAME As String = "FilterOperatorName"
+    Private Const LIST_SQL As String = "SELECT FilterOperatorId, FieldDataType AS [Field Data Type], FilterOperatorName AS [Filter Operator Name], SQL AS [SQL], ValueRequired AS [Value Required], ValueDataType AS [Value Data Type] FROM [Core].[FilterOperator]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY FilterOperatorName"
+#End Region
 
     Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
         Return New FilterArguments()
@@ -126,6 +135,14 @@ Partial Public Class FilterOperator
     End Class   ' FilterArguments
 
     Partial Public Class FieldNames
+        Public Const [SQL] As String = "SQL"
+        Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+        Public Const CreatedDateTime As String = "CreatedDateTime"
+        Public Const DeletedDate As String = "DeletedDate"
+        Public Const FieldDataType As String = "FieldDataType"
+        Public Const FilterOperatorName As String = "FilterOperatorName"
+        Public Const ValueDataType As String = "ValueDataType"
+        Public Const ValueRequired As String = "ValueRequired"
 
         Public Shared Function ToArray() As String()
             ' The order matches the columns in the SELECT statements and in mDataTableInit.
@@ -424,7 +441,7 @@ Partial Public Class FilterOperator
     Public Overrides Function OpenRecord(ByVal value As Object) As Torvovia.Interfaces.IMethodResult
         ' Zero, including Nothing converted by CInt, is refused before any query runs.
         If CInt(value) = 0 Then
-            Return New MethodResult(MethodResult.MethodResultStatus.NoId, "Unable to open record where Id has not been specified.")
+            Return New MethodResult(IMethodResult.MethodResultStatus.NoId, "Unable to open record where Id has not been specified.")
         Else
             Dim args As New FilterArguments
             With args
@@ -486,9 +503,9 @@ Partial Public Class FilterOperator
                 Dim rslt As New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveRecordData(Me, rslt.ErrorMessage) Then
                     If broadCastEvents Then Broadcast(action, ID)
-                    rslt.Result = MethodResult.MethodResultStatus.Pass
+                    rslt.Result = IMethodResult.MethodResultStatus.Pass
                 Else
-                    rslt.Result = MethodResult.MethodResultStatus.FailedDataValidation
+                    rslt.Result = IMethodResult.MethodResultStatus.FailedDataValidation
                 End If
                 Return rslt
 
@@ -503,7 +520,7 @@ Partial Public Class FilterOperator
                 If vres.Count > 0 Then
                     Return New MethodResult(vres)
                 ElseIf Not Me.HasChanges Then
-                    Return New MethodResult(MethodResult.MethodResultStatus.Pass)
+                    Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
                 End If
 
                 Try
@@ -516,7 +533,7 @@ Partial Public Class FilterOperator
                     Dim rowsAffected As Int32 = ExecuteNonQuery(mSysArgs, mDbTransaction, MyDbCommand)
                     If rowsAffected = 0 Then
                         ReOpenRequired = True
-                        Return New MethodResult(MethodResult.MethodResultStatus.NoRecordUpdated)
+                        Return New MethodResult(IMethodResult.MethodResultStatus.NoRecordUpdated)
                     End If
 
                     ' Only an insert takes the identity from ReturnId. An update keeps its
@@ -536,7 +553,7 @@ Partial Public Class FilterOperator
                     ' From now on, updates target the saved id through OldId.
                     OldId = ID
                     mbIsNew = False
-                    result.Result = MethodResult.MethodResultStatus.Pass
+                    result.Result = IMethodResult.MethodResultStatus.Pass
                 Catch ex As Exception
                     ' Any exception becomes a failed result rather than propagating, so callers
                     ' must check Result.
@@ -731,7 +748,7 @@ Partial Public Class FilterOperator
         Dim action As Torvovia.Interfaces.IObjectEvents.zalbeRexAction = IObjectEvents.zalbeRexAction.RecordDeleted
         Dim dResult As Torvovia.Interfaces.IMethodResult
         If value.Equals(0) Then
-            Return New MethodResult(MethodResult.MethodResultStatus.NoId, "Unable to delete " & ClassNameAsWords & " & record where FilterOperatorId has not been specified.")
+            Return New MethodResult(IMethodResult.MethodResultStatus.NoId, "Unable to delete " & ClassNameAsWords & " & record where FilterOperatorId has not been specified.")
         End If
 
         Select Case mSysArgs.ClientType
@@ -753,19 +770,19 @@ Partial Public Class FilterOperator
                     ' Then the record is just returned as 'Passed'.  
                     ' i.e. a deleted record does not delete again, yet does not fail either.
                     If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
-                        Return New MethodResult(MethodResult.MethodResultStatus.Pass)
+                        Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
                     End If
-                    If Not dResult.Result = MethodResult.MethodResultStatus.Pass Then
+                    If Not dResult.Result = IMethodResult.MethodResultStatus.Pass Then
                         Return dResult
                     End If
                     ' ignoreWarnings is always True here, so only blocking errors such as
                     ' statistic filters still using this operator stop the delete.
                     dResult = DeleteRecordOK(value, True)
-                    If Not dResult.Result = MethodResult.MethodResultStatus.Pass Then
+                    If Not dResult.Result = IMethodResult.MethodResultStatus.Pass Then
                         Return dResult
                     End If
                     dResult = DeleteChildren(CInt(value), broadCastEvents, ignoreWarnings)
-                    If Not dResult.Result = MethodResult.MethodResultStatus.Pass Then
+                    If Not dResult.Result = IMethodResult.MethodResultStatus.Pass Then
                         Return dResult
                     End If
 
@@ -784,7 +801,7 @@ Partial Public Class FilterOperator
 
                     DeleteRecordAudit()
                     If broadCastEvents Then Broadcast(action, value)
-                    Return New MethodResult(MethodResult.MethodResultStatus.Pass)
+                    Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
 
                 Catch exDb As Exception
                     If TypeOf exDb Is SqlClient.SqlException Then
@@ -803,15 +820,15 @@ Partial Public Class FilterOperator
 
     Public Overrides Function DeleteRecordOK(value As Object, ignoreWarnings As Boolean) As IMethodResult
 
-        Dim result As New MethodResult(MethodResult.MethodResultStatus.Fail)
+        Dim result As New MethodResult(IMethodResult.MethodResultStatus.Fail)
 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WinForms, ISystemArguments.ClientTypeIndex.Web
                 ' Client Server and Web Torvovia Core application use the same business objects for required operation
                 If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, result.ErrorMessage, result.WarningMessage, ignoreWarnings) Then
-                    result.Result = MethodResult.MethodResultStatus.Pass
+                    result.Result = IMethodResult.MethodResultStatus.Pass
                 Else
-                    result.Result = MethodResult.MethodResultStatus.Fail
+                    result.Result = IMethodResult.MethodResultStatus.Fail
                 End If
                 Return result
 
@@ -837,12 +854,12 @@ Partial Public Class FilterOperator
                     Return result
                 Else
                     If ignoreWarnings Then
-                        Return New MethodResult(MethodResult.MethodResultStatus.Pass)
+                        Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
                     Else
                         If Len(result.WarningMessage) > 0 Then
                             Return result
                         Else
-                            result.Result = MethodResult.MethodResultStatus.Pass
+                            result.Result = IMethodResult.MethodResultStatus.Pass
                             Return result
                         End If
                     End If
@@ -867,7 +884,7 @@ Partial Public Class FilterOperator
 
     Protected Overrides Function DeleteChildren(value As Object, broadCastEvents As Boolean, ignoreWarnings As Boolean) As Torvovia.Interfaces.IMethodResult
         Try
-            Return New MethodResult(MethodResult.MethodResultStatus.Pass)
+            Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
         Catch ex As Exception
             Return New MethodResult("Error deleting child records for Filter Operator", ex)
         End Try
@@ -887,7 +904,7 @@ Partial Public Class FilterOperator
         If "DeletedDate".Length <> 0 Then
             Dim obj As New FilterOperator(mSysArgs, mDbTransaction)
             Dim result As IMethodResult = obj.OpenRecord(value)
-            If result.Result <> MethodResult.MethodResultStatus.Pass Then
+            If result.Result <> IMethodResult.MethodResultStatus.Pass Then
                 Throw New ApplicationException(result.ErrorMessage)
             End If
             ' The date is taken before DeletedDate is cleared, because the save below overwrites
@@ -898,7 +915,7 @@ Partial Public Class FilterOperator
             ' Reactivation is a normal save of the cleared DeletedDate. Any failed save result is
             ' raised as an ApplicationException, and then children are not reactivated.
             result = obj.SaveRecord()
-            If result.Result <> MethodResult.MethodResultStatus.Pass Then
+            If result.Result <> IMethodResult.MethodResultStatus.Pass Then
                 Throw New ApplicationException(result.ErrorMessage)
             End If
             ReActivateChildRecords(value, originalDeletedDate)

@@ -2,6 +2,7 @@ Imports System.ComponentModel
 Imports System.ComponentModel.DataAnnotations
 
 Partial Public Class FilterOperatorIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of FilterOperator)
 
     Public Sub SetData(queryableItems As IQueryable(Of FilterOperator))
         _queryableItems = queryableItems

@@ -82,19 +82,19 @@ Public Class FilterParameter
     End Sub
 
     Public Overridable Sub CreateParameter(ByVal db As Database, ByVal cmd As DbCommand,
-                                       ByVal szNamedParameter As String, ByVal parameterValue As Object)
+                                       ByVal szNamedParameter As String, ByVal parameterValue As Object) Implements IFilterParameter.CreateParameter
 
         db.AddInParameter(cmd, szNamedParameter, DbType, parameterValue)
 
     End Sub
 
-    Public Overridable Sub CreateParameter(ByVal db As Database, ByVal cmd As DbCommand)
+    Public Overridable Sub CreateParameter(ByVal db As Database, ByVal cmd As DbCommand) Implements IFilterParameter.CreateParameter
 
         db.AddInParameter(cmd, Me.ParameterNameSafe, DbType, Me.FieldValue)
 
     End Sub
 
-    Public Overridable Sub CreateNumberedParameter(ByVal db As Database, ByVal cmd As DbCommand)
+    Public Overridable Sub CreateNumberedParameter(ByVal db As Database, ByVal cmd As DbCommand) Implements IFilterParameter.CreateNumberedParameter
 
         Dim szNamedParameter As String = "@p" & (cmd.Parameters.Count + 1)
         db.AddInParameter(cmd, szNamedParameter, DbType, Me.FieldValue)

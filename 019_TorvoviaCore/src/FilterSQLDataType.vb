@@ -8,6 +8,40 @@ Imports System.ComponentModel.DataAnnotations
 <DataContract>
 Partial Public Class FilterSQLDataType
   Inherits BaseBusinessClass
+#Region "Class Constants"
+  Public Shared ReadOnly Property ClassNameToText As String = "Filter SQL Data Type"
+  Public Const TABLE_NAME As String = "[Core].[FilterSQLDataType]"
+  Public Const DISPLAY_FIELDNAME As String = "FilterSQLDataTypeName"
+  Private Const LIST_SQL As String = "SELECT FilterSQLDataTypeId, FilterSQLDataTypeName AS [Filter SQL Data Type Name] FROM [Core].[FilterSQLDataType]"
+  Private Const LIST_SQL_ORDER_BY As String = " ORDER BY FilterSQLDataTypeName"
+#End Region
+#Region "Enums"
+  ''' <summary>
+  ''' The [Core].[FilterSQLDataType] ids, one per SQL Server data type name.
+  ''' </summary>
+  Public Enum FilterSQLDataTypeIndex
+    [bigint] = 1
+    [bit]
+    [char]
+    [date]
+    [datetime]
+    [datetime2]
+    [datetimeoffset]
+    [decimal]
+    [float]
+    [int]
+    [money]
+    [nchar]
+    [ntext]
+    [nvarchar]
+    [real]
+    [smallint]
+    [smallmoney]
+    [text]
+    [tinyint]
+    [varchar]
+  End Enum
+#End Region
 
 #Region "Filter Arguments Class"
   Public Overloads Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
@@ -353,7 +387,7 @@ Partial Public Class FilterSQLDataType
     ' CInt turns Nothing into 0, which gets this message. DBNull or text that is not a number
     ' throws InvalidCastException instead.
     If CInt(value) = 0 Then
-      Return New MethodResult(MethodResult.MethodResultStatus.INVALIDCONDITION,
+      Return New MethodResult(IMethodResult.MethodResultStatus.INVALIDCONDITION,
        "Unable to open record where Id has not been specified.")
     Else
       Dim f As New FilterArguments
@@ -412,9 +446,9 @@ Partial Public Class FilterSQLDataType
             If broadCastEvents Then
               Broadcast(ObjectEvent, Me.ID)
             End If
-            .Result = MethodResult.MethodResultStatus.SUCCESS
+            .Result = IMethodResult.MethodResultStatus.SUCCESS
           Else
-            .Result = MethodResult.MethodResultStatus.FAILED
+            .Result = IMethodResult.MethodResultStatus.FAILED
           End If
           Return providerResult
         End With
@@ -425,7 +459,7 @@ Partial Public Class FilterSQLDataType
     If errors.Count > 0 Then
       Return New MethodResult(errors)
     ElseIf HasChanges = False Then
-      Return New MethodResult(MethodResult.MethodResultStatus.SUCCESS)
+      Return New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
     End If
     Try
       Dim cmd As System.Data.Common.DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
@@ -435,7 +469,7 @@ Partial Public Class FilterSQLDataType
       If ExecuteNonQuery(mSysArgs, mDbTransaction, cmd) = 0 Then
         'Record not inserted or updated (probably concurrency error)
         ReOpenRequired = True
-        Return New MethodResult(MethodResult.MethodResultStatus.CONCURRENCY_ERROR_OCCURED)
+        Return New MethodResult(IMethodResult.MethodResultStatus.CONCURRENCY_ERROR_OCCURED)
       Else
         If mbIsNew Then
           mDataRow("FilterSQLDataTypeId") = CInt(mDb.GetParameterValue(cmd, "ReturnId"))
@@ -454,7 +488,7 @@ Partial Public Class FilterSQLDataType
         ' OldId must follow the saved ID so the next update's WhereId points at this row.
         OldId = ID
         mbIsNew = False
-        result.Result = MethodResult.MethodResultStatus.SUCCESS
+        result.Result = IMethodResult.MethodResultStatus.SUCCESS
       End If
     Catch ex As Exception
       ' Exceptions are caught and returned in the result. Callers must check Result rather than
@@ -601,9 +635,9 @@ Partial Public Class FilterSQLDataType
               If broadCastEvents Then
                 Broadcast(ObjectEvent, Me.ID)
               End If
-              .Result = MethodResult.MethodResultStatus.SUCCESS
+              .Result = IMethodResult.MethodResultStatus.SUCCESS
             Else
-              .Result = MethodResult.MethodResultStatus.FAILED
+              .Result = IMethodResult.MethodResultStatus.FAILED
             End If
             Return providerResult
           End With
@@ -614,17 +648,17 @@ Partial Public Class FilterSQLDataType
         ' EnforceDelete is set, success is returned without deleting it again or auditing. This
         ' test runs before the OpenRecord result is checked.
         If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
-          Return New MethodResult(MethodResult.MethodResultStatus.SUCCESS)
+          Return New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
         End If
-        If result.Result <> MethodResult.MethodResultStatus.SUCCESS Then
+        If result.Result <> IMethodResult.MethodResultStatus.SUCCESS Then
           Return result
         End If
         ' Warnings are always ignored at this step, so only blocking errors stop the delete. The
         ' caller's ignoreWarnings goes to DeleteChildren and to the remote provider instead.
         result = DeleteRecordOK(value, True)
-        If result.Result = MethodResult.MethodResultStatus.SUCCESS Then
+        If result.Result = IMethodResult.MethodResultStatus.SUCCESS Then
           result = DeleteChildren(CInt(value), broadCastEvents, ignoreWarnings)
-          If result.Result <> MethodResult.MethodResultStatus.SUCCESS Then
+          If result.Result <> IMethodResult.MethodResultStatus.SUCCESS Then
             Return result
           End If
           Dim f As New FilterArguments
@@ -640,7 +674,7 @@ Partial Public Class FilterSQLDataType
           If broadCastEvents Then
             Broadcast(ObjectEvent, value)
           End If
-          Return New MethodResult(MethodResult.MethodResultStatus.SUCCESS)
+          Return New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
         Else
           Return result
         End If
@@ -656,20 +690,20 @@ Partial Public Class FilterSQLDataType
         End If
       End Try
     Else
-      Return New MethodResult(MethodResult.MethodResultStatus.INVALIDCONDITION,
+      Return New MethodResult(IMethodResult.MethodResultStatus.INVALIDCONDITION,
        "Unable to delete " & ClassNameAsWords & " & record where FilterSQLDataTypeId has not been specified.")
     End If
   End Function
 
   Public Overloads Overrides Function DeleteRecordOK(value As Object, ignoreWarnings As Boolean) As IMethodResult
-    Dim result As New MethodResult(MethodResult.MethodResultStatus.INVALIDCONDITION)
+    Dim result As New MethodResult(IMethodResult.MethodResultStatus.INVALIDCONDITION)
     Select Case mSysArgs.ClientType
       Case ISystemArguments.ClientTypeIndex.RadMobileClient, ISystemArguments.ClientTypeIndex.RadWebClient
         ' The remote provider fills in ErrorMessage and WarningMessage directly on this result.
         If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, result.ErrorMessage, result.WarningMessage, ignoreWarnings) Then
-          result.Result = MethodResult.MethodResultStatus.SUCCESS
+          result.Result = IMethodResult.MethodResultStatus.SUCCESS
         Else
-          result.Result = MethodResult.MethodResultStatus.INVALIDCONDITION
+          result.Result = IMethodResult.MethodResultStatus.INVALIDCONDITION
         End If
         Return result
     End Select
@@ -693,12 +727,12 @@ Partial Public Class FilterSQLDataType
     If Len(result.ErrorMessage) > 0 Then
       Return result
     ElseIf ignoreWarnings Then
-      Return New MethodResult(MethodResult.MethodResultStatus.SUCCESS)
+      Return New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
     ElseIf Len(result.WarningMessage) > 0 Then
       Return result
     End If
     'ok to delete
-    result.Result = MethodResult.MethodResultStatus.SUCCESS
+    result.Result = IMethodResult.MethodResultStatus.SUCCESS
     Return result
   End Function
 
@@ -716,7 +750,7 @@ Partial Public Class FilterSQLDataType
 
   Protected Overrides Function DeleteChildren(value As Object, broadCastEvents As Boolean, ignoreWarnings As Boolean) As IMethodResult
     Try
-      Return New MethodResult(MethodResult.MethodResultStatus.SUCCESS)
+      Return New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
     Catch ex As Exception
       Return New MethodResult("Error deleting child records for Filter SQLData Type", ex)
     End Try
@@ -1002,7 +1036,7 @@ Partial Public Class FilterSQLDataType
       If mDataRow Is Nothing Then
         NewData()
       End If
-      Torvovia.Core.RecordDataToDataRow(value, mDataRow)
+      Torvovia.Core.Data.RecordDataToDataRow(value, mDataRow)
       OldId = ID
       mbIsNew = CInt(mDataRow("FilterSQLDataTypeId")) = 0
       RecordIsDeleted = Me.DeletedDate <> EmptyDateValue
@@ -1038,6 +1072,9 @@ Partial Public Class FilterSQLDataType
   End Sub
 
   Partial Public Class FieldNames
+      Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+      Public Const CreatedDateTime As String = "CreatedDateTime"
+      Public Const DeletedDate As String = "DeletedDate"
 
     Public Shared Function ToArray() As String()
       ' InitDataRow and GetFieldNames both take their column list from here.

@@ -2,6 +2,7 @@ Imports System.ComponentModel
 Imports System.ComponentModel.DataAnnotations
 
 Partial Public Class FilterSQLDataTypeIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of FilterSQLDataType)
 
     Public Sub SetData(queryableItems As IQueryable(Of FilterSQLDataType))
         _queryableItems = queryableItems

@@ -8,6 +8,28 @@ Imports Torvovia.Core.WelteLix
 
 Partial Public Class FtpAccessDirection
 	Inherits Core.WelteLix.BaseBusinessClass
+#Region "Class Constants"
+	Public Const TABLE_NAME As String = "[Core].[FTPAccessDirection]"
+	Public Const PRIMARY_KEY_FIELDNAME As String = "FTPAccessDirectionId"
+	Public Const DISPLAY_FIELDNAME As String = "FTPAccessDirectionName"
+	Private Const LIST_SQL As String = "SELECT FTPAccessDirectionId, FTPAccessDirectionName AS [FTP Access Direction Name] FROM [Core].[FTPAccessDirection]"
+	Private Const LIST_SQL_ORDER_BY As String = " ORDER BY FTPAccessDirectionName"
+#End Region
+#Region "Enums"
+	''' <summary>
+	''' The [Core].[FTPAccessDirection] ids. Up and Down are the directions FtpFactory processes; they
+	''' need a source or destination folder, hence their second names.
+	''' </summary>
+	Public Enum FtpAccessDirectionIndex
+		Up = 1
+		UpSourceFolder = 1
+		Down = 2
+		DownDestinationFolder = 2
+		UpNoSourceFolder = 3
+		OtherEmailFileWrite = 4
+		TorvoviaCustomerCare = 5
+	End Enum
+#End Region
 
 #Region "Standard Syntax"
 	Public Overrides Function CreateInstanceOfFilterArguments() As Interfaces.IFilterArguments
@@ -599,7 +621,7 @@ Partial Public Class FtpAccessDirection
 		Return Me.GetType.Name
 	End Function
 
-	Public Sub New(ByVal sysArgs As Interfaces.ISystemArguments, ByRef dbTrans As System.Data.Common.DbTransaction)
+	Public Sub New(ByVal sysArgs As Interfaces.ISystemArguments, Optional ByRef dbTrans As System.Data.Common.DbTransaction = Nothing)
 		MyBase.New(sysArgs, dbTrans)
 	End Sub
 

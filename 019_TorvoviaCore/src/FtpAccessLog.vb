@@ -1,5 +1,12 @@
 Partial Public Class FtpAccessLog
 	Inherits WelteLix.BaseBusinessClass
+#Region "Class Constants"
+	Public Const TABLE_NAME As String = "[Core].[FTPAccessLog]"
+	Public Const PRIMARY_KEY_FIELDNAME As String = "FTPAccessLogId"
+	Public Const DISPLAY_FIELDNAME As String = "ExeName"
+	Private Const LIST_SQL As String = "SELECT FTPAccessLogId, FTPAccessId AS [FTP Access Id], FTPAccessLogTypeId AS [FTP Access Log Type Id], Dated AS [Dated], Details AS [Details], MachineName AS [Machine Name], ExeName AS [Exe Name], AppUserId AS [App User Id] FROM [Core].[FTPAccessLog]"
+	Private Const LIST_SQL_ORDER_BY As String = " ORDER BY ExeName"
+#End Region
 
 #Region " Constructor(s) & initialisation "
 
@@ -941,7 +948,7 @@ Partial Public Class FtpAccessLog
 
 #End Region
 
-	Public Sub New(ByVal sysArgs As Interfaces.ISystemArguments, ByRef dbTrans As System.Data.Common.DbTransaction)
+	Public Sub New(ByVal sysArgs As Interfaces.ISystemArguments, Optional ByRef dbTrans As System.Data.Common.DbTransaction = Nothing)
 		MyBase.New(sysArgs, dbTrans)
 	End Sub
 
@@ -1074,6 +1081,15 @@ Partial Public Class FtpAccessLog
 	End Class
 
 	Partial Public Class FieldNames
+		Public Const AppUserId As String = "AppUserId"
+		Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+		Public Const CreatedDateTime As String = "CreatedDateTime"
+		Public Const Dated As String = "Dated"
+		Public Const DeletedDate As String = "DeletedDate"
+		Public Const Details As String = "Details"
+		Public Const FtpAccessId As String = "FtpAccessId"
+		Public Const FtpAccessLogTypeId As String = "FtpAccessLogTypeId"
+		Public Const MachineName As String = "MachineName"
 		''' <summary>
 		''' The order matches the columns created in DataTableInit.
 		''' </summary>

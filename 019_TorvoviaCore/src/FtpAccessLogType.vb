@@ -3,11 +3,27 @@ Imports System.ServiceModel
 Imports System.Text
 Imports Torvovia.Core.WelteLix
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 Imports Torvovia.Interfaces.WelteLix.ControlProperties
 
 Partial Public Class FtpAccessLogType
-  Inherits BaseBusinessClass
+  Inherits WelteLix.BaseBusinessClass
+#Region "Enums"
+  ''' <summary>
+  ''' The [Core].[FTPAccessLogType] ids that FtpFactory writes.
+  ''' </summary>
+  Public Enum FtpAccessLogTypeIndex
+    Info = 1
+    [Error] = 2
+  End Enum
+#End Region
+#Region "Class Constants"
+  Public Const TABLE_NAME As String = "[Core].[FTPAccessLogType]"
+  Public Const PRIMARY_KEY_FIELDNAME As String = "FTPAccessLogTypeId"
+  Public Const DISPLAY_FIELDNAME As String = "FTPAccessLogTypeDescription"
+  Private Const LIST_SQL As String = "SELECT FTPAccessLogTypeId, FTPAccessLogTypeCode AS [FTP Access Log Type Code], FTPAccessLogTypeDescription AS [FTP Access Log Type Description] FROM [Core].[FTPAccessLogType]"
+  Private Const LIST_SQL_ORDER_BY As String = " ORDER BY FTPAccessLogTypeDescription"
+#End Region
 
 #Region "Base Business Methods"
 
@@ -119,8 +135,8 @@ Partial Public Class FtpAccessLogType
       }
     End Get
   End Property
-  Public Overrides Function GetUIGroupControlProperties() As List(Of ControlGroupProperties)
-    Dim properties As New List(Of ControlGroupProperties)
+  Public Overrides Function GetUIGroupControlProperties() As List(Of Interfaces.WelteLix.ControlGroupProperties)
+    Dim properties As New List(Of Interfaces.WelteLix.ControlGroupProperties)
     Return properties
   End Function
   Public Overrides Function GetEditUISchema() As List(Of Interfaces.WelteLix.ControlProperties)
@@ -325,7 +341,7 @@ Partial Public Class FtpAccessLogType
         Throw New SystemException("filterArgs.OptionalStringArgument not supported.")
     End Select
     ' This adds an equality filter on the empty date marker, so only live rows are returned.
-    If hideDeletedRecords Then CType(filterArgs, FilterArguments).DeletedDate("=") = Torvovia.Interfaces.EmptyDateValue
+    If hideDeletedRecords Then CType(filterArgs, FilterArguments).DeletedDate("=") = Torvovia.Interfaces.Constants.EmptyDateValue
 
     Dim fetchDataTable As DataTable = Me.GetDataTable(filterArgs, fieldList, orderBySQL, joinList)
     ' Column 0 is the ID. It is hidden from grids but stays in the table for lookups.
@@ -475,7 +491,7 @@ Partial Public Class FtpAccessLogType
     Return Me.GetType.Name
   End Function
 
-  Public Sub New(ByVal sysArgs As ISystemArguments, ByRef dbTrans As System.Data.Common.DbTransaction)
+  Public Sub New(ByVal sysArgs As ISystemArguments, Optional ByRef dbTrans As System.Data.Common.DbTransaction = Nothing)
     MyBase.New(sysArgs, dbTrans)
   End Sub
   Public Overrides Sub NewCommon(ByVal dbTrans As System.Data.Common.DbTransaction)
@@ -558,6 +574,10 @@ Partial Public Class FtpAccessLogType
   End Class
 
   Partial Public Class FieldNames
+      Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+      Public Const CreatedDateTime As String = "CreatedDateTime"
+      Public Const DeletedDate As String = "DeletedDate"
+      Public Const FtpAccessLogTypeCode As String = "FtpAccessLogTypeCode"
     ''' <summary>
     ''' The order matches the column order in DataTableInit.
     ''' </summary>

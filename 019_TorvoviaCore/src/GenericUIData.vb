@@ -7,7 +7,7 @@ Imports Torvovia.Interfaces
 ''' sits in front of it. Used to size and label the field's control.
 ''' </summary>
 Public Class GenericUIData
-    Implements IGenericUIData
+    Implements IGenericUIData, IRadPropertyKey
 
     Public Property DisplayNameAttrib As DisplayNameAttribute Implements IGenericUIData.DisplayNameAttrib
     Public Property RequiredAttrib As RequiredAttribute Implements IGenericUIData.RequiredAttrib
@@ -59,6 +59,6 @@ Public Class GenericUIData
         End Get
     End Property
 
-    Public Property RadPropertyKey As RadPropertyKey Implements IRadPropertyKey.RadPropertyKey
+    Public Property RadPropertyKey As RadPropertyKey Implements IRadPropertyKey.RadPropertyKey, IGenericUIData.RadPropertyKey
 
 End Class

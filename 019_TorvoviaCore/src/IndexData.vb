@@ -1,6 +1,7 @@
 Imports Torvovia.Core.Helpers
 
 Partial Public Class CriteriaMethodIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of CriteriaMethod)
 
     ''' <summary>
     ''' Each index model below repeats this pattern. The query is stored as given and read only when
@@ -34,6 +35,7 @@ Partial Public Class CriteriaMethodIndexData
 End Class
 
 Partial Public Class OutputSubscriptionIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of OutputSubscription)
 
     Public Sub SetData(ByVal queryableItems As IQueryable(Of OutputSubscription))
         _queryableItems = queryableItems
@@ -66,6 +68,7 @@ Partial Public Class OutputSubscriptionIndexData
 End Class
 
 Partial Public Class DeliveryFormatIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of DeliveryFormat)
 
     Public Sub SetData(ByVal queryableItems As IQueryable(Of DeliveryFormat))
         _queryableItems = queryableItems
@@ -89,6 +92,7 @@ End Class
 
 
 Partial Public Class DeliveryMethodIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of DeliveryMethod)
 
     Public Sub SetData(ByVal queryableItems As IQueryable(Of DeliveryMethod))
         _queryableItems = queryableItems
@@ -118,6 +122,7 @@ Partial Public Class DeliveryMethodIndexData
 End Class
 
 Partial Public Class DeliveryMethodModeIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of DeliveryMethodMode)
 
     Public Sub SetData(ByVal queryableItems As IQueryable(Of DeliveryMethodMode))
         _queryableItems = queryableItems

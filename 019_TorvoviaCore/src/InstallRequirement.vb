@@ -9,6 +9,13 @@ Imports System.Text
 <DataContract()>
 Partial Public Class InstallRequirement
     Inherits BaseBusinessClass
+#Region "Class Constants"
+    Public Const ClassNameToText As String = "Install Requirement"
+    Public Const TABLE_NAME As String = "[Core].[InstallRequirement]"
+    Public Const DISPLAY_FIELDNAME As String = "InstallRequirementName"
+    Private Const LIST_SQL As String = "SELECT InstallRequirementID, InstallRequirementName AS [Install Requirement Name], InstallRequirementDescription AS [Install Requirement Description], InstallRequirementStep AS [Install Requirement Step], InstallRequirementSQLCheck AS [Install Requirement SQL Check], InstallRequirementNavigation AS [Install Requirement Navigation] FROM [Core].[InstallRequirement]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY InstallRequirementName"
+#End Region
 
     Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
         Return New InstallRequirement.FilterArguments
@@ -123,6 +130,13 @@ Partial Public Class InstallRequirement
 
 #Region " Class Specific Field Names Class "
 	Partial Public Class FieldNames
+		Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+		Public Const CreatedDateTime As String = "CreatedDateTime"
+		Public Const DeletedDate As String = "DeletedDate"
+		Public Const InstallRequirementDescription As String = "InstallRequirementDescription"
+		Public Const InstallRequirementNavigation As String = "InstallRequirementNavigation"
+		Public Const InstallRequirementSQLCheck As String = "InstallRequirementSQLCheck"
+		Public Const InstallRequirementStep As String = "InstallRequirementStep"
 
 		Public Shared Function ToArray() As String()
 			' The order matches the columns built in mDataTableInit. InitDataRow passes this array

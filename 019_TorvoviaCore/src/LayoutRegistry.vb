@@ -12,6 +12,13 @@ Imports System.Linq
 Imports Torvovia.Interfaces
 Partial Public Class LayoutRegistry
   Inherits BaseBusinessClass
+#Region "Class Constants"
+  Public Const ClassNameToText As String = "Layout Registry"
+  Public Const TABLE_NAME As String = "[Core].[LayoutRegistry]"
+  Public Const DISPLAY_FIELDNAME As String = "LayoutBranchName"
+  Private Const LIST_SQL As String = "SELECT LayoutRegistryID, AppUserID AS [App User ID], LayoutBranchName AS [Layout Branch Name], LayoutKey AS [Layout Key], LayoutName AS [Layout Name], LayoutXML AS [Layout XML], IsPrivate AS [Is Private], IsLockedToUser AS [Is Locked To User], LastUpdatedDateTime AS [Last Updated Date Time], LastUpdatedByAppUserID AS [Last Updated By App User ID] FROM [Core].[LayoutRegistry]"
+  Private Const LIST_SQL_ORDER_BY As String = " ORDER BY LayoutBranchName"
+#End Region
 
 #Region "Filter Class"
 

@@ -7,6 +7,7 @@ Imports System.ComponentModel
 ''' </summary>
 ''' <remarks></remarks>
 Partial Public Class LayoutRegistryIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of LayoutRegistry)
 
     ''' <summary>
     ''' Must be called before PaginatedList is read. The stored query is paged again on every read.

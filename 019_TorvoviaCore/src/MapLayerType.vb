@@ -11,7 +11,14 @@ Imports Torvovia.Interfaces
 Imports Torvovia.Core.WelteLix
 
 Partial Public Class MapLayerType
-    Inherits BaseBusinessClass
+    Inherits WelteLix.BaseBusinessClass
+#Region "Class Constants"
+    Public Const TABLE_NAME As String = "[Core].[MapLayerType]"
+    Public Const PRIMARY_KEY_FIELDNAME As String = "MapLayerTypeId"
+    Public Const DISPLAY_FIELDNAME As String = "MapLayerTypeDescription"
+    Private Const LIST_SQL As String = "SELECT MapLayerTypeId, MapLayerTypeDescription AS [Map Layer Type Description] FROM [Core].[MapLayerType]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY MapLayerTypeDescription"
+#End Region
 
 
 #Region " Class Level Methods & Properties"
@@ -636,9 +643,9 @@ Partial Public Class MapLayerType
                 Throw New System.SystemException("filterArgs.OptionalStringArgument not supported.")
         End Select
 
-        sWhere = BaseBusinessClass.CreateWhereFromArrayList(filterArgs)
+        sWhere = WelteLix.BaseBusinessClass.CreateWhereFromArrayList(filterArgs)
 
-        Using cmd As DbCommand = BaseBusinessClass.CreateCommand(SysArgs, mDbTransaction, filterArgs, sSQL, sWhere, sOrderBy, sWhereExtra)
+        Using cmd As DbCommand = WelteLix.BaseBusinessClass.CreateCommand(SysArgs, mDbTransaction, filterArgs, sSQL, sWhere, sOrderBy, sWhereExtra)
             Return Data.ExecuteDataTable(SysArgs, mDbTransaction, cmd)
         End Using
 
@@ -675,7 +682,7 @@ Partial Public Class MapLayerType
                 Throw New System.SystemException("filterArgs.OptionalStringArgument not supported.")
         End Select
 
-        sWhere = BaseBusinessClass.CreateWhereFromArrayList(filterArgs)
+        sWhere = WelteLix.BaseBusinessClass.CreateWhereFromArrayList(filterArgs)
         Return FetchListForComboControl(filterArgs, sSQL, sWhere, sOrderBy, sWhereExtra)
 
     End Function
@@ -694,7 +701,7 @@ Partial Public Class MapLayerType
         Dim myItems As New List(Of MapLayerType)
         Dim oItem As MapLayerType
         Dim sbSQL As New StringBuilder
-        Dim sWhere As String = BaseBusinessClass.CreateWhereFromArrayList(filterArgs)
+        Dim sWhere As String = WelteLix.BaseBusinessClass.CreateWhereFromArrayList(filterArgs)
         ' The WHERE text comes from the filter arguments. Their values are attached by
         ' FilterArgsToDbCommand below.
         Dim sSQL As String = $"SELECT * FROM {TABLE_NAME}{sWhere}"
@@ -761,7 +768,7 @@ Partial Public Class MapLayerType
     ''' <summary>
     ''' New.
     ''' </summary>
-    Public Sub New(sysArgs As ISystemArguments, ByRef dbTrans As DbTransaction)
+    Public Sub New(sysArgs As ISystemArguments, Optional ByRef dbTrans As DbTransaction = Nothing)
         MyBase.New(sysArgs, dbTrans)
 
     End Sub
@@ -860,6 +867,9 @@ Partial Public Class MapLayerType
     End Class
 
     Partial Public Class FieldNames
+        Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+        Public Const CreatedDateTime As String = "CreatedDateTime"
+        Public Const DeletedDate As String = "DeletedDate"
         Public Shared Function ToArray() As String()
             Return (New String() {
                     "MapLayerTypeId",

@@ -1,5 +1,12 @@
 Partial Public Class MapProvider
     Inherits WelteLix.BaseBusinessClass
+#Region "Class Constants"
+    Public Const TABLE_NAME As String = "[Core].[MapProvider]"
+    Public Const PRIMARY_KEY_FIELDNAME As String = "MapProviderId"
+    Public Const DISPLAY_FIELDNAME As String = "MapProviderDescription"
+    Private Const LIST_SQL As String = "SELECT MapProviderId, MapProviderCode AS [Map Provider Code], MapProviderDescription AS [Map Provider Description], APIKey AS [API Key], Active AS [Active], DiskCacheFolder AS [Disk Cache Folder], DefaultMapLayerId AS [Default Map Layer Id], Attribution AS [Attribution] FROM [Core].[MapProvider]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY MapProviderDescription"
+#End Region
 
 #Region "Class Level Variables"
 
@@ -14,6 +21,14 @@ Partial Public Class MapProvider
 #Region "Field Names"
 
     Partial Public Class FieldNames
+        Public Const Active As String = "Active"
+        Public Const ApiKey As String = "ApiKey"
+        Public Const Attribution As String = "Attribution"
+        Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+        Public Const CreatedDateTime As String = "CreatedDateTime"
+        Public Const DefaultMapLayerId As String = "DefaultMapLayerId"
+        Public Const DiskCacheFolder As String = "DiskCacheFolder"
+        Public Const MapProviderCode As String = "MapProviderCode"
         Public Shared Function ToArray() As String()
             ' Same order as the columns added in DataTableInit.
             Return New String() {"MapProviderId", MapProviderCode, "MapProviderDescription", ApiKey, Active, DiskCacheFolder _
@@ -870,7 +885,7 @@ Partial Public Class MapProvider
         Return Me.GetType.Name
     End Function
 
-    Public Sub New(sysArgs As Interfaces.ISystemArguments, ByRef dbTrans As System.Data.Common.DbTransaction)
+    Public Sub New(sysArgs As Interfaces.ISystemArguments, Optional ByRef dbTrans As System.Data.Common.DbTransaction = Nothing)
         MyBase.New(sysArgs, dbTrans)
     End Sub
 

@@ -3,7 +3,7 @@ Imports Torvovia.Interfaces
 Imports Torvovia.Core.WelteLix
 
 Partial Public Class MapProviderLayer
-    Inherits BaseBusinessClass
+    Inherits WelteLix.BaseBusinessClass
 
     Public Class FilterArguments
         Inherits BaseFilterArguments
@@ -113,6 +113,12 @@ Partial Public Class MapProviderLayer
     ''' Helper class for working with DataSets bound to FieldNames such as DataGridView controls where (default) column names are known.
     ''' </summary>
     Partial Public Class FieldNames
+        Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+        Public Const CreatedDateTime As String = "CreatedDateTime"
+        Public Const DeletedDate As String = "DeletedDate"
+        Public Const MapLayerTypeId As String = "MapLayerTypeId"
+        Public Const MapProviderId As String = "MapProviderId"
+        Public Const UrlFormatString As String = "UrlFormatString"
         ''' <summary>
         ''' Order follows the columns added in DataTableInit.
         ''' </summary>

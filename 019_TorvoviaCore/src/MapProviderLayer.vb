@@ -6,7 +6,16 @@ Imports Torvovia.Interfaces
 Imports Torvovia.Interfaces.WelteLix
 
 Partial Public Class MapProviderLayer
-    Inherits BaseBusinessClass
+    Inherits WelteLix.BaseBusinessClass
+    Private mMapLayerType As MapLayerType
+    Private mMapProvider As MapProvider
+#Region "Class Constants"
+    Public Const TABLE_NAME As String = "[Core].[MapProviderLayer]"
+    Public Const PRIMARY_KEY_FIELDNAME As String = "MapProviderLayerId"
+    Public Const DISPLAY_FIELDNAME As String = "LayerDescription"
+    Private Const LIST_SQL As String = "SELECT MapProviderLayerId, MapProviderId AS [Map Provider Id], MapLayerTypeId AS [Map Layer Type Id], LayerDescription AS [Layer Description], URLFormatString AS [URL Format String] FROM [Core].[MapProviderLayer]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY LayerDescription"
+#End Region
 
 #Region "Filters"
 
@@ -236,20 +245,20 @@ Partial Public Class MapProviderLayer
         End Get
     End Property
 
-    Public Overrides Function GetUIActions() As System.Collections.Generic.List(Of WelteLix.UIAction)
+    Public Overrides Function GetUIActions() As System.Collections.Generic.List(Of Interfaces.WelteLix.UIAction)
         Return MyBase.GetUIActions()
     End Function
 
 
-    Public Overrides Sub ProcessUIAction(ByVal action As WelteLix.UIAction)
+    Public Overrides Sub ProcessUIAction(ByVal action As Interfaces.WelteLix.UIAction)
 
     End Sub
 
     ''' <summary>
     ''' Returns a collection of ControlGroupProperties used to define the layout of the data entry screen's control grouping.
     ''' </summary>
-    Public Overrides Function GetUIGroupControlProperties() As System.Collections.Generic.List(Of WelteLix.ControlGroupProperties)
-        Dim c As New System.Collections.Generic.List(Of WelteLix.ControlGroupProperties)
+    Public Overrides Function GetUIGroupControlProperties() As System.Collections.Generic.List(Of Interfaces.WelteLix.ControlGroupProperties)
+        Dim c As New System.Collections.Generic.List(Of Interfaces.WelteLix.ControlGroupProperties)
 
         Return c
     End Function
@@ -257,8 +266,8 @@ Partial Public Class MapProviderLayer
     ''' <summary>
     ''' Returns a collection of ControlProperties used to render an edit screen's UI
     ''' </summary>
-    Public Overrides Function GetEditUISchema() As System.Collections.Generic.List(Of WelteLix.ControlProperties)
-        Dim c As New System.Collections.Generic.List(Of WelteLix.ControlProperties)
+    Public Overrides Function GetEditUISchema() As System.Collections.Generic.List(Of Interfaces.WelteLix.ControlProperties)
+        Dim c As New System.Collections.Generic.List(Of Interfaces.WelteLix.ControlProperties)
         ' 0 is the unselected id, matching the check in ValidateRecord.
         Dim ctrlProps As New ControlProperties() With {.ControlGroupIndex = 0, .PropertyName = "MapProviderId", .Caption = "Map Provider", .ControlTypeName = "LookUpEdit", .IgnoreValue = 0, .InitialValue = MapProviderId, .LookUpDataObject = New MapProvider(SysArgs), .ValidationMethod = ControlProperties.ValidationMethodIndex.MustSupplyAValue}
         c.Add(ctrlProps)
@@ -290,8 +299,8 @@ Partial Public Class MapProviderLayer
     ''' <summary>
     ''' Provides a list of BusinessObjectDependant in order to invoke popup edit sessions for objects dependant upon the current objects state. 
     ''' </summary>
-    Public Overrides Function GetUIDependants() As System.Collections.Generic.List(Of WelteLix.BusinessObjectDependant)
-        Dim c As New System.Collections.Generic.List(Of WelteLix.BusinessObjectDependant)
+    Public Overrides Function GetUIDependants() As System.Collections.Generic.List(Of Interfaces.WelteLix.BusinessObjectDependant)
+        Dim c As New System.Collections.Generic.List(Of Interfaces.WelteLix.BusinessObjectDependant)
 
         Return c
     End Function
@@ -303,12 +312,12 @@ Partial Public Class MapProviderLayer
     ''' <summary>
     ''' Returns a collection of ControlProperties used to assign Data to a List UI's controls
     ''' </summary>
-    Public Overrides Function GetFetchListUISchema() As System.Collections.Generic.List(Of WelteLix.ControlProperties)
-        Dim c As New System.Collections.Generic.List(Of WelteLix.ControlProperties)
+    Public Overrides Function GetFetchListUISchema() As System.Collections.Generic.List(Of Interfaces.WelteLix.ControlProperties)
+        Dim c As New System.Collections.Generic.List(Of Interfaces.WelteLix.ControlProperties)
 
-        Dim ctrlProps As New WelteLix.ControlProperties(0, "MapProviderId", "Map Provider", "LookUpEdit", 0, 0, New MapProvider(SysArgs))
+        Dim ctrlProps As New Interfaces.WelteLix.ControlProperties(0, "MapProviderId", "Map Provider", "LookUpEdit", 0, 0, New MapProvider(SysArgs))
         c.Add(ctrlProps)
-        ctrlProps = New WelteLix.ControlProperties(0, "MapLayerTypeId", "Map Layer Type", "LookUpEdit", 0, 0, New MapLayerType(SysArgs))
+        ctrlProps = New Interfaces.WelteLix.ControlProperties(0, "MapLayerTypeId", "Map Layer Type", "LookUpEdit", 0, 0, New MapLayerType(SysArgs))
         c.Add(ctrlProps)
 
         Return c
@@ -317,12 +326,12 @@ Partial Public Class MapProviderLayer
     ''' <summary>
     ''' Returns a collection of ControlProperties used to create and assign values to Report Criteria
     ''' </summary>
-    Public Overrides Function GetReportCriteriaUISchema() As System.Collections.Generic.List(Of WelteLix.ControlProperties)
-        Dim c As New System.Collections.Generic.List(Of WelteLix.ControlProperties)
+    Public Overrides Function GetReportCriteriaUISchema() As System.Collections.Generic.List(Of Interfaces.WelteLix.ControlProperties)
+        Dim c As New System.Collections.Generic.List(Of Interfaces.WelteLix.ControlProperties)
 
-        Dim ctrlProps As New WelteLix.ControlProperties(0, "MapProviderId", "Map Provider", "LookUpEdit", 0, 0, New MapProvider(SysArgs))
+        Dim ctrlProps As New Interfaces.WelteLix.ControlProperties(0, "MapProviderId", "Map Provider", "LookUpEdit", 0, 0, New MapProvider(SysArgs))
         c.Add(ctrlProps)
-        ctrlProps = New WelteLix.ControlProperties(0, "MapLayerTypeId", "Map Layer Type", "LookUpEdit", 0, 0, New MapLayerType(SysArgs))
+        ctrlProps = New Interfaces.WelteLix.ControlProperties(0, "MapLayerTypeId", "Map Layer Type", "LookUpEdit", 0, 0, New MapLayerType(SysArgs))
         c.Add(ctrlProps)
 
         Return c
@@ -939,7 +948,7 @@ Partial Public Class MapProviderLayer
     ''' When creating our own business object we MUST pass on a unique instance of the parent classes DbConnection and DbTransaction objects.
     ''' </summary>
     ''' <remarks>A DbTransaction object's life span typically equals the class instance that creates and assigns it to the connections Transaction property.</remarks>
-    Public Sub New(ByVal sysArgs As ISystemArguments, ByRef dbTrans As DbTransaction)
+    Public Sub New(ByVal sysArgs As ISystemArguments, Optional ByRef dbTrans As DbTransaction = Nothing)
         MyBase.New(sysArgs, dbTrans)
     End Sub
 

@@ -14,6 +14,11 @@ Imports System.ComponentModel.DataAnnotations
 <DataContract()>
 Public Class ModuleLicense
   Inherits BaseBusinessClass
+#Region "Class Constants"
+  Public Const ClassNameToText As String = "Module License"
+  Private Const LIST_SQL As String = "SELECT LicenseId, ModuleKey AS [Module Key], ModuleName AS [Module Name], ValidationKey AS [Validation Key], LicenseInfo AS [License Info] FROM [Core].[ModuleLicense]"
+  Private Const LIST_SQL_ORDER_BY As String = " ORDER BY ModuleName"
+#End Region
 
 #Region "Constants"
 

@@ -3,6 +3,7 @@ Imports System.ComponentModel.DataAnnotations
 Imports Torvovia.Core.Helpers
 
 Partial Public Class ModuleLicenseIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of ModuleLicense)
 
     Public Sub SetData(queryableItems As IQueryable(Of ModuleLicense))
         _queryableItems = queryableItems

@@ -13,6 +13,17 @@ Imports System.Text
 <DataContractAttribute()> _
 Partial Public Class ObjectSecurity
     Inherits BaseBusinessClass
+#Region "Class Constants"
+    Public Const SECURITY_SET_OBJECT_DATATABLE_NAME As String = "ObjectSecurity"
+    Public Const SECURITY_SET_GROUP_DATATABLE_NAME As String = "ObjectSecurityGroup"
+    Public Const SECURITY_SET_MAP_DATATABLE_NAME As String = "ObjectSecurityMap"
+    Public Const SECURITY_SET_VERSION_DATATABLE_NAME As String = "SecuritySetVersion"
+    Public Const ClassNameToText As String = "Object Security"
+    Public Const TABLE_NAME As String = "[Core].[ObjectSecurity]"
+    Public Const DISPLAY_FIELDNAME As String = "ObjectSecurityName"
+    Private Const LIST_SQL As String = "SELECT ObjectSecurityId, ObjectSecurityName AS [Object Security Name], AssemblyName AS [Assembly Name], ParentName AS [Parent Name], ParentTypeName AS [Parent Type Name], ChildName AS [Child Name], ChildTypeName AS [Child Type Name], KeyName AS [Key Name], IsProtected AS [Is Protected], InheritingName AS [Inheriting Name] FROM [Core].[ObjectSecurity]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY ObjectSecurityName"
+#End Region
 
 
     ''' <summary>

@@ -9,6 +9,13 @@ Imports Torvovia.Interfaces
 <DataContract>
 Partial Public Class ObjectSecurityGroup
     Inherits BaseBusinessClass
+#Region "Class Constants"
+    Public Shared ReadOnly Property ClassNameToText As String = "Object Security Group"
+    Public Const TABLE_NAME As String = "[Core].[ObjectSecurityGroup]"
+    Public Const DISPLAY_FIELDNAME As String = "ObjectSecurityGroupName"
+    Private Const LIST_SQL As String = "SELECT ObjectSecurityGroupId, ObjectSecurityGroupName AS [Object Security Group Name] FROM [Core].[ObjectSecurityGroup]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY ObjectSecurityGroupName"
+#End Region
 
 #Region "Constants"
 

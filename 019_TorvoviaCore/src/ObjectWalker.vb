@@ -14,10 +14,10 @@ Public Class ObjectWalker
     Implements IObjectWalker
     Implements Torvovia.Core.Translation.ITranslationWalkerLink
 
-    Public Property TraceWriteOn As Boolean
-    Public Property AppUserId As Object
-    Public Property WriteMissingControlTypesToTrace As Boolean
-    Public Property WriteTraceForTypeName As String
+    Public Property TraceWriteOn As Boolean Implements IObjectWalker.TraceWriteOn
+    Public Property AppUserId As Object Implements IObjectWalker.AppUserId
+    Public Property WriteMissingControlTypesToTrace As Boolean Implements Translation.ITranslationWalkerLink.WriteMissingControlTypesToTrace, IObjectWalker.WriteMissingControlTypesToTrace
+    Public Property WriteTraceForTypeName As String Implements IObjectWalker.WriteTraceForTypeName
     Private mSysArgs As ISystemArguments
     Private _Translator As IObjectWalkerTranslator
     ''' <summary>
@@ -154,7 +154,7 @@ Public Class ObjectWalker
     ''' Translation is forced on and security off, regardless of the object's own flags or the
     ''' translator's Enabled setting.
     ''' </summary>
-    Public Sub WalkTransaltion(obj As Object)
+    Public Sub WalkTransaltion(obj As Object) Implements IObjectWalker.WalkTransaltion
         _thisTranslationEnabled = True
         _thisSecurityEnabled = False
         Walk(obj, String.Empty)
@@ -164,7 +164,7 @@ Public Class ObjectWalker
     ''' This is the entry point that honours per-object flags and loads security data for the
     ''' current user before walking.
     ''' </summary>
-    Public Sub Walk(parentTypeName As String, obj As Object)
+    Public Sub Walk(parentTypeName As String, obj As Object) Implements IObjectWalker.Walk
         _thisTranslationEnabled = GetPropertyValueDefaultValueOfFalseOverrides(obj, "TranslationEnabled", Translator.Enabled)
         ' Security runs only when the manager is enabled and uses AppUserGroupWithPermissionTypes,
         ' subject to the object's own SecurityEnabled.
@@ -490,7 +490,7 @@ Public Class ObjectWalker
     ''' <summary>
     ''' Setting this to Nothing turns later walks into no-ops.
     ''' </summary>
-    Public Property Cache As UITranslationDataSet
+    Public Property Cache As UITranslationDataSet Implements Translation.ITranslationWalkerLink.Cache
         Get
             Return mCache
         End Get
@@ -743,7 +743,7 @@ Public Class ObjectWalker
     ''' are searched, then those of its base type. Found controls are only ever switched on, never
     ''' off.
     ''' </summary>
-    Public Sub ObjectEnabledAndVisibleStatesReset(ByVal parentTypeName As String, ByVal uiObject As Object, ByVal objectSecurityNodes As Collection)
+    Public Sub ObjectEnabledAndVisibleStatesReset(ByVal parentTypeName As String, ByVal uiObject As Object, ByVal objectSecurityNodes As Collection) Implements IObjectWalker.ObjectEnabledAndVisibleStatesReset
 
         ' this method looks for a set of controls on a user interface object, what objects
         ' have been passed omn objectSecurityNodes, and that the first existing entry defined

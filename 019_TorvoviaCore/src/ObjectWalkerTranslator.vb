@@ -42,7 +42,7 @@ Public Class ObjectWalkerTranslator
     Public Property IsCaseSensitive As Boolean = False
 
     Private _TranslationTypeID As Integer
-    Public Property TranslationId As Integer
+    Public Property TranslationId As Integer Implements Interfaces.IObjectWalkerTranslator.TranslationId
         Get
             Return _TranslationTypeID
         End Get
@@ -153,7 +153,7 @@ Public Class ObjectWalkerTranslator
         End If
 
     End Sub
-    Public Function TranslateText(ByVal messageString As String) As String
+    Public Function TranslateText(ByVal messageString As String) As String Implements Interfaces.IObjectWalkerTranslator.TranslateText
         Return TranslateText(messageString, FindAndReplacetMethodIndex.[Default])
     End Function
     Public Function TranslateText(ByVal messageString As String, ByVal replaceMethod As FindAndReplacetMethodIndex) As String
@@ -189,7 +189,7 @@ Public Class ObjectWalkerTranslator
     ''' Uses only entries flagged TranslatePivotReports. The message and FindText both pass
     ''' through Util.ConvertPascalCase before the whole-word, case-insensitive match.
     ''' </summary>
-    Public Function TranslateTextForPivotReport(ByVal messageString As String) As String
+    Public Function TranslateTextForPivotReport(ByVal messageString As String) As String Implements Interfaces.IObjectWalkerTranslator.TranslateTextForPivotReport
 
         For Each item As UITranslationDataSet.TranslationTextRow In WalkerLink.Cache.TranslationText
             If item.TranslationTypeID = TranslationId AndAlso item.TranslatePivotReports Then

@@ -13,6 +13,24 @@ Imports System.Data.Common
 <DataContractAttribute>
 Partial Public Class OutputSubscription
 	Inherits BaseBusinessClass
+	''' <summary>
+	''' Set by the subscription wizard: the subscription is not chosen yet, so ValidateRecord does not require it.
+	''' </summary>
+	Public Property ValidateForWizard As Boolean
+    Private mDataFormat As CriteriaMethod
+    Private mDeliveryFormat As DeliveryFormat
+    Private mDeliveryMethod As DeliveryMethod
+    Private mDeliveryStatus As DeliveryStatus
+    Private mFTPAccess As FtpAccess
+    Private mReportCriteriaControlFilterArgument As ReportCriteriaControlFilterArgument
+    Private mSubscription As Subscription
+#Region "Class Constants"
+	Public Const ClassNameToText As String = "Output Subscription"
+	Public Const TABLE_NAME As String = "[Core].[OutputSubscription]"
+	Public Const DISPLAY_FIELDNAME As String = "SubscriptionId"
+	Private Const LIST_SQL As String = "SELECT OutputSubscriptionId, SubscriptionId AS [Subscription Id], DeliveryMethodId AS [Delivery Method Id], DataFormatId AS [Data Format Id], DeliveryFormatId AS [Delivery Format Id], FilenameFormat AS [Filename Format], CustomCriteria AS [Custom Criteria], DeliveryPath AS [Delivery Path], EmailAddress AS [Email Address], SubscriberQuery AS [Subscriber Query], DeliveryStatusId AS [Delivery Status Id], ReportCriteriaControlFilterArgumentID AS [Report Criteria Control Filter Argument ID], SubscriberColumnEmailAddress AS [Subscriber Column Email Address], SubscriberFilterMatchData AS [Subscriber Filter Match Data], FTPAccessId AS [FTP Access Id] FROM [Core].[OutputSubscription]"
+	Private Const LIST_SQL_ORDER_BY As String = " ORDER BY SubscriptionId"
+#End Region
 
 	Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
 
@@ -2395,6 +2413,22 @@ Partial Public Class OutputSubscription
 #End Region
 
 	Partial Public Class FieldNames
+		Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+		Public Const CreatedDateTime As String = "CreatedDateTime"
+		Public Const CustomCriteria As String = "CustomCriteria"
+		Public Const DataFormatId As String = "DataFormatId"
+		Public Const DeletedDate As String = "DeletedDate"
+		Public Const DeliveryFormatId As String = "DeliveryFormatId"
+		Public Const DeliveryMethodId As String = "DeliveryMethodId"
+		Public Const DeliveryPath As String = "DeliveryPath"
+		Public Const DeliveryStatusId As String = "DeliveryStatusId"
+		Public Const EmailAddress As String = "EmailAddress"
+		Public Const FTPAccessId As String = "FTPAccessId"
+		Public Const FilenameFormat As String = "FilenameFormat"
+		Public Const ReportCriteriaControlFilterArgumentID As String = "ReportCriteriaControlFilterArgumentID"
+		Public Const SubscriberColumnEmailAddress As String = "SubscriberColumnEmailAddress"
+		Public Const SubscriberFilterMatchData As String = "SubscriberFilterMatchData"
+		Public Const SubscriberQuery As String = "SubscriberQuery"
 		Public Shared Function ToArray() As String()
 
 			Return New String() {

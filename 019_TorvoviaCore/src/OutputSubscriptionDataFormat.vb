@@ -8,6 +8,13 @@ Imports System.ComponentModel.DataAnnotations
 <DataContract()> _
 Partial Public Class OutputSubscriptionDataFormat
   Inherits Torvovia.Core.BaseBusinessClass
+#Region "Class Constants"
+  Public Const ClassNameToText As String = "Output Subscription Data Format"
+  Public Const TABLE_NAME As String = "[Core].[OutputSubscriptionDataFormat]"
+  Public Const DISPLAY_FIELDNAME As String = "OutputSubscriptionDataFormatDescription"
+  Private Const LIST_SQL As String = "SELECT OutputSubscriptionDataFormatId, OutputSubscriptionDataFormatCode AS [Output Subscription Data Format Code], OutputSubscriptionDataFormatDescription AS [Output Subscription Data Format Description] FROM [Core].[OutputSubscriptionDataFormat]"
+  Private Const LIST_SQL_ORDER_BY As String = " ORDER BY OutputSubscriptionDataFormatDescription"
+#End Region
 
   Public Overrides Function CreateInstanceOfFilterArguments() As Torvovia.Interfaces.IFilterArguments
     Return New FilterArguments
@@ -1333,6 +1340,10 @@ Partial Public Class OutputSubscriptionDataFormat
   End Class
 
   Partial Public Class FieldNames
+      Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+      Public Const CreatedDateTime As String = "CreatedDateTime"
+      Public Const DeletedDate As String = "DeletedDate"
+      Public Const OutputSubscriptionDataFormatCode As String = "OutputSubscriptionDataFormatCode"
 
     ''' <summary>
     ''' The columns are listed in the same order as mDataTableInit.

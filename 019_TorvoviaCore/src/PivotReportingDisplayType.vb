@@ -4,7 +4,14 @@ Imports Torvovia.Interfaces
 Imports Torvovia.Core.WelteLix
 Imports System.Reflection
 Partial Public Class PivotReportingDisplayType
-  Inherits BaseBusinessClass
+  Inherits WelteLix.BaseBusinessClass
+#Region "Class Constants"
+  Public Const TABLE_NAME As String = "[Core].[PivotReportingDisplayType]"
+  Public Const PRIMARY_KEY_FIELDNAME As String = "PivotReportingDisplayTypeId"
+  Public Const DISPLAY_FIELDNAME As String = "PivotReportingDisplayTypeName"
+  Private Const LIST_SQL As String = "SELECT PivotReportingDisplayTypeId, PivotReportingDisplayTypeName AS [Pivot Reporting Display Type Name] FROM [Core].[PivotReportingDisplayType]"
+  Private Const LIST_SQL_ORDER_BY As String = " ORDER BY PivotReportingDisplayTypeName"
+#End Region
   #Region "Class Methods - CreateInstanceOfFilterArguments"
   Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
     Return New PivotReportingDisplayType.FilterArguments
@@ -504,7 +511,7 @@ Partial Public Class PivotReportingDisplayType
   End Function
 
 #Region " Constructors / Dispose "
-  Public Sub New(ByVal sysArgs As ISystemArguments, ByRef dbTrans As DbTransaction)
+  Public Sub New(ByVal sysArgs As ISystemArguments, Optional ByRef dbTrans As DbTransaction = Nothing)
     MyBase.New(sysArgs, dbTrans)
   End Sub
 
@@ -575,6 +582,8 @@ Partial Public Class PivotReportingDisplayType
   End Class
 
   Partial Public Class FieldNames
+      Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+      Public Const CreatedDateTime As String = "CreatedDateTime"
     Public Shared Function ToArray() As String()
       Return {"PivotReportingDisplayTypeId", "PivotReportingDisplayTypeName", CreatedDateTime, ConcurTimeStamp}
     End Function

@@ -11,6 +11,35 @@ Imports System.IO
 <DataContract()>
 Partial Public Class PivotReportingTemplate
     Inherits Torvovia.Core.WelteLix.BaseBusinessClass
+    Private mAppUser As AppUser
+    Private mMasterTemplate As PivotReportingTemplate
+    Private mPivotReportingTemplateGroup As PivotReportingTemplateGroup
+#Region "Class Constants"
+    Private Const SQL_EXPORT_QUERY As String = "SELECT * FROM [Core].[PivotReportingTemplate] WHERE MasterTemplateId IS NULL{0}"
+    Private UseLinqDataSourceHasChanged As Boolean
+    Public Const ClassNameToText As String = "Pivot Reporting Template"
+    Public Const TABLE_NAME As String = "[Core].[PivotReportingTemplate]"
+    Private Const LIST_SQL As String = "SELECT PivotReportingTemplateId, Title AS [Title], Description AS [Description], SqlQueryString AS [Sql Query String], LayoutStringXML AS [Layout String XML], ParameterInfoXML AS [Parameter Info XML], IsCustomQuery AS [Is Custom Query], AppUserId AS [App User Id], DisplayTypeId AS [Display Type Id], MasterTemplateId AS [Master Template Id], PivotReportingTemplateGroupId AS [Pivot Reporting Template Group Id], TableOrViewName AS [Table Or View Name], UseLinqDataSource AS [Use Linq Data Source], UseCurrentConnection AS [Use Current Connection], AlternativeConnectionString AS [Alternative Connection String], Version AS [Version] FROM [Core].[PivotReportingTemplate]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY Title"
+#End Region
+#Region " Enums "
+    ''' <summary>
+    ''' The [Core].[PivotReportingDisplayType] ids: how a template's data is shown.
+    ''' </summary>
+    Public Enum DisplayTypeIndex
+        PivotGrid = 1
+        ChartArea = 2
+        PivotGridWithChart = 3
+        Grid = 4
+        Report = 5
+        Chart = 6
+        ChartAndPivotGrid = 7
+        Both = 8
+        ChartOnly = 9
+        GridOnly = 10
+        PivotGridOnly = 11
+    End Enum
+#End Region
 
 #Region " Constants "
     Public Const DISPLAY_FIELDNAME As String = "Title"
@@ -1499,7 +1528,7 @@ Partial Public Class PivotReportingTemplate
     End Function
 #End Region
 
-    Public Sub New(ByVal sysArgs As Interfaces.ISystemArguments, ByRef dbTrans As Common.DbTransaction)
+    Public Sub New(ByVal sysArgs As Interfaces.ISystemArguments, Optional ByRef dbTrans As Common.DbTransaction = Nothing)
         MyBase.New(sysArgs, dbTrans)
     End Sub
 
@@ -1872,6 +1901,21 @@ Partial Public Class PivotReportingTemplate
     End Class
 
     Partial Public Class FieldNames
+        Public Const AlternativeConnectionString As String = "AlternativeConnectionString"
+        Public Const AppUserId As String = "AppUserId"
+        Public Const CreatedDateTime As String = "CreatedDateTime"
+        Public Const Description As String = "Description"
+        Public Const DisplayTypeId As String = "DisplayTypeId"
+        Public Const IsCustomQuery As String = "IsCustomQuery"
+        Public Const LayoutStringXML As String = "LayoutStringXML"
+        Public Const MasterTemplateId As String = "MasterTemplateId"
+        Public Const ParameterInfoXML As String = "ParameterInfoXML"
+        Public Const PivotReportingTemplateGroupId As String = "PivotReportingTemplateGroupId"
+        Public Const SqlQueryString As String = "SqlQueryString"
+        Public Const TableOrViewName As String = "TableOrViewName"
+        Public Const UseCurrentConnection As String = "UseCurrentConnection"
+        Public Const UseLinqDataSource As String = "UseLinqDataSource"
+        Public Const ConcurTimestamp As String = "ConcurTimestamp"
         ''' <summary>
         ''' Not used in current release
         ''' </summary>

@@ -11,7 +11,14 @@ Imports Torvovia.Interfaces
 Imports Torvovia.Interfaces.WelteLix
 
 Partial Public Class PivotReportingTemplateGroup
-    Inherits BaseBusinessClass
+    Inherits WelteLix.BaseBusinessClass
+#Region "Class Constants"
+    Public Const TABLE_NAME As String = "[Core].[PivotReportingTemplateGroup]"
+    Public Const PRIMARY_KEY_FIELDNAME As String = "PivotReportingTemplateGroupId"
+    Public Const DISPLAY_FIELDNAME As String = "GroupName"
+    Private Const LIST_SQL As String = "SELECT PivotReportingTemplateGroupId, GroupName AS [Group Name], GroupColour AS [Group Colour], SortOrder AS [Sort Order] FROM [Core].[PivotReportingTemplateGroup]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY GroupName"
+#End Region
 
     Public Overrides Function CreateInstanceOfFilterArguments() As Interfaces.IFilterArguments
         Return New FilterArguments
@@ -373,8 +380,8 @@ Partial Public Class PivotReportingTemplateGroup
     Public Overrides Function DeleteRecordOK(ByVal value As Object, Optional bIgnoreWarnings As Boolean = False) As IMethodResult
         Dim recordsToDelete As Integer = 0
         Dim recordId As Integer = CType(value, Integer)
-        Dim strWarnings As New Text.StringBuilder
-        Dim strRestricted As New Text.StringBuilder
+        Dim strWarnings As New Global.System.Text.StringBuilder
+        Dim strRestricted As New Global.System.Text.StringBuilder
 
 
         ' The count uses the same transaction, so it includes changes already made but not yet
@@ -624,7 +631,7 @@ Partial Public Class PivotReportingTemplateGroup
         Return Me.GetType.Name
     End Function
 
-    Public Sub New(ByVal sysArgs As ISystemArguments, ByRef dbTrans As Common.DbTransaction)
+    Public Sub New(ByVal sysArgs As ISystemArguments, Optional ByRef dbTrans As Common.DbTransaction = Nothing)
         MyBase.New(sysArgs, dbTrans)
     End Sub
 
@@ -749,6 +756,10 @@ Partial Public Class PivotReportingTemplateGroup
     End Class    'Filter Argument Class
 
     Partial Public Class FieldNames
+        Public Const ConcurTimestamp As String = "ConcurTimestamp"
+        Public Const CreatedDateTime As String = "CreatedDateTime"
+        Public Const GroupColour As String = "GroupColour"
+        Public Const SortOrder As String = "SortOrder"
         Public Shared Function ToArray() As String()
             Return New String() {
                 "PivotReportingTemplateGroupId",

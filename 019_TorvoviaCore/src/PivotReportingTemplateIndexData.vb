@@ -2,6 +2,7 @@ Imports System.ComponentModel
 Imports System.ComponentModel.DataAnnotations
 Imports Torvovia.Core.Helpers
 Partial Public Class PivotReportingTemplateIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of PivotReportingTemplate)
 
     ''' <summary>
     ''' Must be called before reading PaginatedList, which pages the query stored here.

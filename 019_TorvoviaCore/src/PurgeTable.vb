@@ -18,6 +18,15 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 <DataContract()>
 Partial Public Class PurgeTable
     Inherits BaseBusinessClass
+    Private mPurgeTableType As PurgeTableType
+#Region "Class Constants"
+    Private Const SQL_ExportPurgeTableDataSet As String = "SELECT * FROM [Core].[PurgeTable]"
+    Public Const ClassNameToText As String = "Purge Table"
+    Public Const TABLE_NAME As String = "[Core].[PurgeTable]"
+    Public Const DISPLAY_FIELDNAME As String = "PurgeTableName"
+    Private Const LIST_SQL As String = "SELECT PurgeTableID, PurgeTableName AS [Purge Table Name], PurgeTablePrimaryKey AS [Purge Table Primary Key], PurgeTableTypeID AS [Purge Table Type ID], SortOrder AS [Sort Order] FROM [Core].[PurgeTable]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY PurgeTableName"
+#End Region
 
 
     ''' <summary>
@@ -1645,6 +1654,12 @@ Partial Public Class PurgeTable
 #Region " FieldNames Class "
 
     Partial Public Class FieldNames
+        Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+        Public Const CreatedDateTime As String = "CreatedDateTime"
+        Public Const DeletedDate As String = "DeletedDate"
+        Public Const PurgeTablePrimaryKey As String = "PurgeTablePrimaryKey"
+        Public Const PurgeTableTypeID As String = "PurgeTableTypeID"
+        Public Const SortOrder As String = "SortOrder"
         Public Shared Function ToArray() As String()
             ' The same eight columns in the same order as mDataTableInit and the SELECT lists.
             Return {"PurgeTableID", "PurgeTableName", PurgeTablePrimaryKey, PurgeTableTypeID, SortOrder, CreatedDateTime, DeletedDate, ConcurTimeStamp}

@@ -8,6 +8,21 @@ Imports System.Runtime.Serialization
 <DataContract()> _
 Partial Public Class PurgeTableType
     Inherits BaseBusinessClass
+#Region "Class Constants"
+    Public Shared ReadOnly Property ClassNameToText As String = "Purge Table Type"
+    Public Const TABLE_NAME As String = "[Core].[PurgeTableType]"
+    Public Const DISPLAY_FIELDNAME As String = "PurgeTableTypeName"
+    Private Const LIST_SQL As String = "SELECT PurgeTableTypeID, PurgeTableTypeName AS [Purge Table Type Name] FROM [Core].[PurgeTableType]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY PurgeTableTypeName"
+#End Region
+#Region "Enums"
+    ''' <summary>
+    ''' The [Core].[PurgeTableType] ids.
+    ''' </summary>
+    Public Enum PurgeTableTypeIndex
+        InventoryTable = 1
+    End Enum
+#End Region
 
 #Region "Static Public Procedures"
 
@@ -1014,6 +1029,9 @@ Partial Public Class PurgeTableType
 
 #Region "Fields Names"
     Partial Public Class FieldNames
+        Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+        Public Const CreatedDateTime As String = "CreatedDateTime"
+        Public Const DeletedDate As String = "DeletedDate"
 
         Public Shared Function ToArray() As String()
             Dim fields(4) As String

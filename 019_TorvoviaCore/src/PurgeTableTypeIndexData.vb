@@ -3,6 +3,7 @@ Imports System.ComponentModel.DataAnnotations
 Imports Torvovia.Core.Helpers
 
 Partial Public Class PurgeTableTypeIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of PurgeTableType)
 
 	''' <summary>
 	''' Call before reading PaginatedList; it pages this stored query.

@@ -135,10 +135,10 @@ Public Class RadDbDataProvider
 	''' <param name="dataObject">The IDataObject that needs the DataBase</param>
 	''' <returns>Dictionary Key </returns>
 	''' <remarks></remarks>
-	Function GetDbKey(dataObject As Interfaces.IDataObject) As String
+	Function GetDbKey(dataObject As Interfaces.IDataObject) As String Implements Interfaces.IDalvaVanProvider.GetDbKey
 			Return Me.GetDbKey(dataObject.GetTypeName)
 		End Function
-	Function GetDbKey(dataObjectTypeName As String) As String
+	Function GetDbKey(dataObjectTypeName As String) As String Implements Interfaces.IDalvaVanProvider.GetDbKey
 		Return "Default"
 	End Function
 	''' <summary>
@@ -147,11 +147,11 @@ Public Class RadDbDataProvider
 	''' <param name="databaseKey">The Database DictionaryKey used to set the correct connection</param>
 	''' <returns>Enterprise Library Database Connection</returns>
 	''' <remarks></remarks>
-	Function GetDb(ByVal databaseKey As String) As Microsoft.Practices.EnterpriseLibrary.Data.Database
+	Function GetDb(ByVal databaseKey As String) As Microsoft.Practices.EnterpriseLibrary.Data.Database Implements Interfaces.IDalvaVanProvider.GetDb
 		Return Me._Db
 	End Function
 
-	Public Sub SetDbTransaction(dataObject As Torvovia.Interfaces.IDataObject, dbTrans As System.Data.Common.DbTransaction)
+	Public Sub SetDbTransaction(dataObject As Torvovia.Interfaces.IDataObject, dbTrans As System.Data.Common.DbTransaction) Implements Interfaces.IDalvaVanProvider.SetDbTransaction
 		Dim databaseKey As String = Me.GetDbKey(dataObject)
 		If _dbTransactions.ContainsKey(databaseKey) Then
 			_dbTransactions.Item(databaseKey) = dbTrans
@@ -160,7 +160,7 @@ Public Class RadDbDataProvider
 		End If
 	End Sub
 
-	Public Sub ClearDbTransaction(dataObject As Torvovia.Interfaces.IDataObject, dbTrans As System.Data.Common.DbTransaction)
+	Public Sub ClearDbTransaction(dataObject As Torvovia.Interfaces.IDataObject, dbTrans As System.Data.Common.DbTransaction) Implements Interfaces.IDalvaVanProvider.ClearDbTransaction
 		Dim databaseKey As String = Me.GetDbKey(dataObject)
 		If _dbTransactions.ContainsKey(databaseKey) Then
 			_dbTransactions.Item(databaseKey) = Nothing
@@ -354,7 +354,7 @@ Public Class RadDbDataProvider
 	''' <param name="id"></param>
 	''' <returns></returns>
 	''' <remarks></remarks>
-	Public Function ReActivateRecord(dataObject As Interfaces.IDataObject, id As Object) As Boolean
+	Public Function ReActivateRecord(dataObject As Interfaces.IDataObject, id As Object) As Boolean Implements Interfaces.IDalvaVanProvider.ReActivateRecord
 
 		Dim databaseKey As String = Me.GetDbKey(dataObject.GetTypeName)
 		Dim db As Microsoft.Practices.EnterpriseLibrary.Data.Database = Me.GetDb(databaseKey)
@@ -369,7 +369,7 @@ Public Class RadDbDataProvider
 
 	End Function
 
-	Public Sub SetLogger(logger As Interfaces.IRadLogger) Implements Interfaces.IRadLogger.SetLogger
+	Public Sub SetLogger(logger As Interfaces.IRadLogger) Implements Interfaces.IDalvaVanProvider.SetLogger
 	End Sub
 	Public Function PerformGenericOperation(dataObject As Torvovia.Interfaces.IDataObject,
 																				fetchName As String,

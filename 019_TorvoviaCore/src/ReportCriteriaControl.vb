@@ -11,6 +11,14 @@ Imports System.Runtime.Serialization
 <DataContract()>
 Partial Public Class ReportCriteriaControl
   Inherits BaseBusinessClass
+    Private mReportCriteriaGroup As ReportCriteriaGroup
+#Region "Class Constants"
+  Public Const ClassNameToText As String = "Report Criteria Control"
+  Public Const TABLE_NAME As String = "[Core].[ReportCriteriaControl]"
+  Public Const DISPLAY_FIELDNAME As String = "ProcessAssemblyName"
+  Private Const LIST_SQL As String = "SELECT ReportCriteriaControlID, ReportTitle AS [Report Title], ProcessAssemblyName AS [Process Assembly Name], ProcessTypeName AS [Process Type Name], DateLastModified AS [Date Last Modified], ReportCriteriaGroupID AS [Report Criteria Group ID], ReportCriteriaControlSortOrder AS [Report Criteria Control Sort Order], TableOrViewName AS [Table Or View Name] FROM [Core].[ReportCriteriaControl]"
+  Private Const LIST_SQL_ORDER_BY As String = " ORDER BY ProcessAssemblyName"
+#End Region
 
   ''' <summary>
   ''' Returns this class's own FilterArguments, so filters built through the base class start with
@@ -1448,6 +1456,15 @@ Partial Public Class ReportCriteriaControl
 
 #Region " FieldNames "
   Partial Public Class FieldNames
+      Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+      Public Const CreatedDateTime As String = "CreatedDateTime"
+      Public Const DateLastModified As String = "DateLastModified"
+      Public Const DeletedDate As String = "DeletedDate"
+      Public Const ProcessTypeName As String = "ProcessTypeName"
+      Public Const ReportCriteriaControlSortOrder As String = "ReportCriteriaControlSortOrder"
+      Public Const ReportCriteriaGroupID As String = "ReportCriteriaGroupID"
+      Public Const ReportTitle As String = "ReportTitle"
+      Public Const TableOrViewName As String = "TableOrViewName"
 
     Public Shared Function ToArray() As String()
       Return {"ReportCriteriaControlID", ReportTitle, "ProcessAssemblyName", ProcessTypeName, CreatedDateTime, DeletedDate, ConcurTimeStamp, DateLastModified, ReportCriteriaGroupID, ReportCriteriaControlSortOrder, TableOrViewName}

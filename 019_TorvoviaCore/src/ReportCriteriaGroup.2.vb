@@ -14,6 +14,14 @@ Imports System.Text
 <DataContract()>
 Partial Public Class ReportCriteriaGroup
     Inherits BaseBusinessClass
+#Region "Class Constants"
+    Public Const ReportMenuControlTreeDataSource_KeyField As String = "ID"
+    Public Const ClassNameToText As String = "Report Criteria Group"
+    Public Const TABLE_NAME As String = "[Core].[ReportCriteriaGroup]"
+    Public Const DISPLAY_FIELDNAME As String = "ReportCriteriaGroupName"
+    Private Const LIST_SQL As String = "SELECT ReportCriteriaGroupID, ReportCriteriaGroupName AS [Report Criteria Group Name], ReportCriteriaGroupSortOrder AS [Report Criteria Group Sort Order], DateLastModified AS [Date Last Modified] FROM [Core].[ReportCriteriaGroup]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY ReportCriteriaGroupName"
+#End Region
 
 #Region "Overriden Properties..."
     ''' <summary>

@@ -3,6 +3,7 @@ Imports System.ComponentModel.DataAnnotations
 Imports Torvovia.Core.Helpers
 
 Partial Public Class ReportCriteriaGroupIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of ReportCriteriaGroup)
 
     ''' <summary>
     ''' Must be called before PaginatedList is read, because it supplies the source query.

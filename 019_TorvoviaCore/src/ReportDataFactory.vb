@@ -122,7 +122,7 @@ Public Class ReportDataFactory
     <System.ComponentModel.DataAnnotations.UIHint("DDLAppUsers")>
     <RadPropertyKey(ViewTableName, "AppUserId")>
     <RadListFilter(True, 0)>
-    Default Public Property AppUserId(Optional arithOperator As String = "=") As Integer
+    Public Property AppUserId(Optional arithOperator As String = "=") As Integer
       Get
         ' The getter ignores arithOperator and returns the stored value. When no filter is set it
         ' returns 0, which cannot be told apart from a filter on ID 0.
@@ -600,7 +600,7 @@ Public Class ReportDataFactory
 
     <System.ComponentModel.DisplayName("App Log")>
     <RadPropertyKey(ViewTableName, "AppLogID")>
-    Default Public Property AppLogID(Optional arithOperator As String = "=") As Integer
+    Public Property AppLogID(Optional arithOperator As String = "=") As Integer
       Get
         ' The getter returns 0 when no AppLogID filter is set.
         Return Me.GetFilterValue(Of Integer)(ReportDataFactory.AppLogReportCriteriaArguments.ViewTableName, ReportDataFactory.AppLogReportCriteriaArguments.FieldNames.AppLogID, 0)
@@ -879,7 +879,7 @@ Public Class ReportDataFactory
 
     <System.ComponentModel.DisplayName("Product Name")>
     <RadPropertyKey(ViewTableName, "ProductName")>
-    Default Public Property ProductName(Optional arithOperator As String = "=") As String
+    Public Property ProductName(Optional arithOperator As String = "=") As String
       Get
         Return Me.GetFilterValue(Of String)(ReportDataFactory.ApplicationMetricsCriteriaArguments.ViewTableName, ReportDataFactory.ApplicationMetricsCriteriaArguments.FieldNames.ProductName, String.Empty)
       End Get

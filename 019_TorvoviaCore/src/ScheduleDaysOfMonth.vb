@@ -13,6 +13,13 @@ Imports Dapper.Contrib.Extensions
 <DataContract()>
 Partial Public Class ScheduleDaysOfMonth
     Inherits BaseBusinessClass
+#Region "Class Constants"
+    Public Const ClassNameToText As String = "Schedule Days Of Month"
+    Public Const TABLE_NAME As String = "[Core].[ScheduleDaysOfMonth]"
+    Public Const DISPLAY_FIELDNAME As String = "ScheduleDaysOfMonthDescription"
+    Private Const LIST_SQL As String = "SELECT ScheduleDaysOfMonthId, ScheduleDaysOfMonthDescription AS [Schedule Days Of Month Description] FROM [Core].[ScheduleDaysOfMonth]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY ScheduleDaysOfMonthDescription"
+#End Region
 
     Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
         Return New FilterArguments
@@ -97,6 +104,9 @@ Partial Public Class ScheduleDaysOfMonth
         End Property
     End Class
     Partial Class FieldNames
+        Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+        Public Const CreatedDateTime As String = "CreatedDateTime"
+        Public Const DeletedDate As String = "DeletedDate"
         Public Shared Function ToArray() As String()
             ' GetFieldNames and InitDataRow both use this list. A new column must be added here as
             ' well as in mDataTableInit and in the SELECT strings.
@@ -617,7 +627,7 @@ Partial Public Class ScheduleDaysOfMonth
         ' Child records are reactivated only after this record's save succeeds.
         ReActivateChildRecords(value)
     End Sub
-    Function ScheduleDaysOfMonths() As IQueryable(Of ScheduleDaysOfMonth)
+    Overloads Function ScheduleDaysOfMonths() As IQueryable(Of ScheduleDaysOfMonth)
         Return ScheduleDaysOfMonths(New FilterArguments)
     End Function
     Private Overloads Function ScheduleDaysOfMonths(filterArgs As IFilterArguments) As IQueryable(Of ScheduleDaysOfMonth)
@@ -763,7 +773,7 @@ Partial Public Class ScheduleDaysOfMonth
 #End Region
 
 #Region "BIZ METHODS"
-    Function ListAsScheduleDaysOfMonths() As List(Of ScheduleDaysOfMonth)
+    Overloads Function ListAsScheduleDaysOfMonths() As List(Of ScheduleDaysOfMonth)
         Return ListAsScheduleDaysOfMonths(Nothing)
     End Function
     Private Overloads Function ListAsScheduleDaysOfMonths(filterArgs As IFilterArguments) As List(Of ScheduleDaysOfMonth)

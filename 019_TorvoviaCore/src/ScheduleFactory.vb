@@ -4,6 +4,7 @@ Imports Torvovia.Interfaces
 
 Partial Public Class ScheduleFactory
   Implements IRadScheduleFactory
+    Private mScheduleLog As ScheduleLog
 
 #Region "Common Props and Methods"
 
@@ -30,7 +31,7 @@ Partial Public Class ScheduleFactory
     mSysArgs = sysArgs
     ' Only desktop clients get a database, and other client types leave mDb as Nothing. Desktop
     ' arguments must implement IDalvaVanbase or the cast throws.
-    If sysArgs.ClientType = ISystemArguments.ClientTypeIndex.Desktop Then mDb = CType(mSysArgs, IDalvaVanbase).Db
+    If sysArgs.ClientType = ISystemArguments.ClientTypeIndex.Windows Then mDb = CType(mSysArgs, IDalvaVanbase).Db
     mDbTransaction = transaction
   End Sub
 

@@ -13,6 +13,14 @@ Imports System.Linq
 <DataContract>
 Partial Public Class ScheduleLog
   Inherits BaseBusinessClass
+#Region "Class Constants"
+  Private Const ConcurTimeStampFieldName As String = "ConcurTimeStamp"
+  Public Const ClassNameToText As String = "Schedule Log"
+  Public Const TABLE_NAME As String = "[Core].[ScheduleLog]"
+  Public Const DISPLAY_FIELDNAME As String = "ApplicationName"
+  Private Const LIST_SQL As String = "SELECT ScheduleLogId, Dated AS [Dated], SubscriptionName AS [Subscription Name], ScheduleProcessId AS [Schedule Process Id], ScheduleLogImportanceId AS [Schedule Log Importance Id], WorkStationName AS [Work Station Name], ApplicationName AS [Application Name], Information AS [Information] FROM [Core].[ScheduleLog]"
+  Private Const LIST_SQL_ORDER_BY As String = " ORDER BY ApplicationName"
+#End Region
 
 #Region "Constants & Your Enums"
 
@@ -152,6 +160,17 @@ Partial Public Class ScheduleLog
 #Region "Field Names"
 
   Partial Public Class FieldNames
+      Public Const ScheduleLogId As String = "ScheduleLogId"
+      Public Const ApplicationName As String = "ApplicationName"
+      Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+      Public Const CreatedDateTime As String = "CreatedDateTime"
+      Public Const Dated As String = "Dated"
+      Public Const DeletedDate As String = "DeletedDate"
+      Public Const Information As String = "Information"
+      Public Const ScheduleLogImportanceId As String = "ScheduleLogImportanceId"
+      Public Const ScheduleProcessId As String = "ScheduleProcessId"
+      Public Const SubscriptionName As String = "SubscriptionName"
+      Public Const WorkStationName As String = "WorkStationName"
 
     Public Shared Function ToArray() As String()
       ' This array is used by InitDataRow and GetFieldNames, so it must list every column

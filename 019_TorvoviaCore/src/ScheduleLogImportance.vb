@@ -11,6 +11,13 @@ Imports ResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 <DataContract()>
 Public Partial Class ScheduleLogImportance
   Inherits BaseBusinessClass
+#Region "Class Constants"
+  Public Const ClassNameToText As String = "Schedule Log Importance"
+  Public Const TABLE_NAME As String = "[Core].[ScheduleLogImportance]"
+  Public Const DISPLAY_FIELDNAME As String = "ScheduleLogImportanceDescription"
+  Private Const LIST_SQL As String = "SELECT ScheduleLogImportanceId, ScheduleLogImportanceCode AS [Schedule Log Importance Code], ScheduleLogImportanceDescription AS [Schedule Log Importance Description] FROM [Core].[ScheduleLogImportance]"
+  Private Const LIST_SQL_ORDER_BY As String = " ORDER BY ScheduleLogImportanceDescription"
+#End Region
 
   Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
     Return New ScheduleLogImportance.FilterArguments()
@@ -229,7 +236,7 @@ Public Partial Class ScheduleLogImportance
   End Sub
 
   Public Function GetIdByCode(value As String) As Integer
-    Return GetIdByCode(Of Integer)(value)
+    Return MyBase.GetIdByCode(Of Integer)(value)
   End Function
 
   Public Overrides Function GetFieldNames() As String()
@@ -1021,6 +1028,10 @@ Public Partial Class ScheduleLogImportance
 #Region " Field Names "
 
   Partial Public Class FieldNames
+      Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+      Public Const CreatedDateTime As String = "CreatedDateTime"
+      Public Const DeletedDate As String = "DeletedDate"
+      Public Const ScheduleLogImportanceCode As String = "ScheduleLogImportanceCode"
     Public Shared Function ToArray() As String()
       Return {"ScheduleLogImportanceId", ScheduleLogImportanceCode, "ScheduleLogImportanceDescription",
               DeletedDate, CreatedDateTime, ConcurTimeStamp}

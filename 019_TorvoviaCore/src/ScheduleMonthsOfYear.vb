@@ -9,6 +9,13 @@ Imports Torvovia.Interfaces
 
 <DataContract()>
 Partial Public Class ScheduleMonthsOfYear : Inherits BaseBusinessClass
+#Region "Class Constants"
+    Public Const ClassNameToText As String = "Schedule Months Of Year"
+    Public Const TABLE_NAME As String = "[Core].[ScheduleMonthsOfYear]"
+    Public Const DISPLAY_FIELDNAME As String = "ScheduleMonthsOfYearDescription"
+    Private Const LIST_SQL As String = "SELECT ScheduleMonthsOfYearId, ScheduleMonthsOfYearCode AS [Schedule Months Of Year Code], ScheduleMonthsOfYearDescription AS [Schedule Months Of Year Description] FROM [Core].[ScheduleMonthsOfYear]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY ScheduleMonthsOfYearDescription"
+#End Region
 
 #Region "Fields"
 
@@ -1218,6 +1225,10 @@ End Function
 
 #Region "FieldNames"
 	Partial Public Class FieldNames
+		Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+		Public Const CreatedDateTime As String = "CreatedDateTime"
+		Public Const DeletedDate As String = "DeletedDate"
+		Public Const ScheduleMonthsOfYearCode As String = "ScheduleMonthsOfYearCode"
 		Public Shared Function ToArray() As String()
 			' The order matches the columns built in mDataTableInit and the SELECT lists.
 			' GetFieldNames and InitDataRow both rely on this array.

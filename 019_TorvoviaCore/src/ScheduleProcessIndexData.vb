@@ -1,4 +1,5 @@
 Partial Public Class ScheduleProcessIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of ScheduleProcess)
   Private _Page As Integer?
   Private _PageSize As Integer
   Private _HideDeleted As Boolean

@@ -10,6 +10,24 @@ Imports System.ComponentModel.DataAnnotations
 <DataContract>
 Partial Public Class ScheduleTimeInterval
 	Inherits BaseBusinessClass
+#Region "Enums"
+	''' <summary>
+	''' The [Core].[ScheduleTimeInterval] ids: how often a scheduled process recurs.
+	''' </summary>
+	Public Enum ScheduleTimeIntervalIndex
+		OneTime = 1
+		Daily = 2
+		Weekly = 3
+		Monthly = 4
+	End Enum
+#End Region
+#Region "Class Constants"
+	Public Const ClassNameToText As String = "Schedule Time Interval"
+	Public Const TABLE_NAME As String = "[Core].[ScheduleTimeInterval]"
+	Public Const DISPLAY_FIELDNAME As String = "ScheduleTimeIntervalName"
+	Private Const LIST_SQL As String = "SELECT ScheduleTimeIntervalId, ScheduleTimeIntervalName AS [Schedule Time Interval Name] FROM [Core].[ScheduleTimeInterval]"
+	Private Const LIST_SQL_ORDER_BY As String = " ORDER BY ScheduleTimeIntervalName"
+#End Region
 
 	''' <summary>
 	'''  Creates new instance of FilterArguments
@@ -1655,6 +1673,11 @@ Partial Public Class ScheduleTimeInterval
 #Region "FieldNames Class"
 
 	Partial Public Class FieldNames
+		Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+		Public Const CreatedDateTime As String = "CreatedDateTime"
+		Public Const DeletedDate As String = "DeletedDate"
+		Public Const ScheduleTimeIntervalId As String = "ScheduleTimeIntervalId"
+		Public Const ScheduleTimeIntervalName As String = "ScheduleTimeIntervalName"
 
 		Public Shared Function ToArray() As String()
 

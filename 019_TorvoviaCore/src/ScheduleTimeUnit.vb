@@ -15,6 +15,13 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 <DataContract()>
 Partial Public Class ScheduleTimeUnit
 	Inherits BaseBusinessClass
+#Region "Class Constants"
+	Public Const ClassNameToText As String = "Schedule Time Unit"
+	Public Const TABLE_NAME As String = "[Core].[ScheduleTimeUnit]"
+	Public Const DISPLAY_FIELDNAME As String = "ScheduleTimeUnitDescription"
+	Private Const LIST_SQL As String = "SELECT ScheduleTimeUnitId, ScheduleTimeUnitCode AS [Schedule Time Unit Code], ScheduleTimeUnitPluralCode AS [Schedule Time Unit Plural Code], ScheduleTimeUnitDescription AS [Schedule Time Unit Description], ScheduleTimeUnitPluralDescription AS [Schedule Time Unit Plural Description] FROM [Core].[ScheduleTimeUnit]"
+	Private Const LIST_SQL_ORDER_BY As String = " ORDER BY ScheduleTimeUnitDescription"
+#End Region
 
 #Region "Instance Properties (IDataObject)"
 
@@ -1610,6 +1617,12 @@ End Class 'FilterArguments Class
 	''' <remarks>To be used in named 'Db shared' Linq Queries</remarks>
 	''' -----------------------------------------------------------------------------
     Partial Public Class FieldNames
+        Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+        Public Const CreatedDateTime As String = "CreatedDateTime"
+        Public Const DeletedDate As String = "DeletedDate"
+        Public Const ScheduleTimeUnitCode As String = "ScheduleTimeUnitCode"
+        Public Const ScheduleTimeUnitPluralCode As String = "ScheduleTimeUnitPluralCode"
+        Public Const ScheduleTimeUnitPluralDescription As String = "ScheduleTimeUnitPluralDescription"
         Public Shared Function ToArray() As String()
             ' This field order matches the columns in mDataTableInit and GetOpenRecordSelect.
             ' InitDataRow and GetFieldNames both read from this list.

@@ -1,4 +1,5 @@
 Partial Public Class ScheduleTimeUnitIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of ScheduleTimeUnit)
   Private _Page As Integer?
   Private _PageSize As Integer
   Private _HideDeleted As Boolean

@@ -5,9 +5,17 @@ Imports Torvovia.Interfaces
 Imports System.ComponentModel
 Imports System.ComponentModel.DataAnnotations
 Imports System.Data.Common
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 
 <DataContract> Partial Public Class ScheduleWeeksOfMonth
 	Inherits BaseBusinessClass
+#Region "Class Constants"
+	Public Const ClassNameToText As String = "Schedule Weeks Of Month"
+	Public Const TABLE_NAME As String = "[Core].[ScheduleWeeksOfMonth]"
+	Public Const DISPLAY_FIELDNAME As String = "ScheduleWeeksOfMonthDescription"
+	Private Const LIST_SQL As String = "SELECT ScheduleWeeksOfMonthId, ScheduleWeeksOfMonthCode AS [Schedule Weeks Of Month Code], ScheduleWeeksOfMonthDescription AS [Schedule Weeks Of Month Description] FROM [Core].[ScheduleWeeksOfMonth]"
+	Private Const LIST_SQL_ORDER_BY As String = " ORDER BY ScheduleWeeksOfMonthDescription"
+#End Region
 
  	Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
 		Return New FilterArguments

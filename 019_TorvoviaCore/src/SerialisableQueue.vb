@@ -80,6 +80,18 @@ Partial Public Class SerialisableQueue(Of T)
     ''' <summary>
     ''' Serialises this whole queue, including its settings and node chain, through Util.
     ''' </summary>
+    ''' <summary>
+    ''' True when a node of the queue holds an item equal to the given one.
+    ''' </summary>
+    Public Function Contains(item As T) As Boolean
+        Dim n As SerialisableQueueNode(Of T) = _root
+        While n IsNot Nothing
+            If Object.Equals(n.Data, item) Then Return True
+            n = n.NextNode
+        End While
+        Return False
+    End Function
+
     Public Function GetSerialisedString() As String
         Return Util.SerializeObjectToBase64String(Me)
     End Function

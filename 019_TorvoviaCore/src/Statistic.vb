@@ -15,6 +15,13 @@ Imports System.ComponentModel.DataAnnotations.Schema
 <DataContract>
 Partial Public Class Statistic
     Inherits BaseBusinessClass
+#Region "Class Constants"
+    Public Const ClassNameToText As String = "Statistic"
+    Public Const TABLE_NAME As String = "[Core].[Statistic]"
+    Public Const DISPLAY_FIELDNAME As String = "Title"
+    Private Const LIST_SQL As String = "SELECT StatisticId, Title AS [Title], Description AS [Description], Version AS [Version], StatisticType AS [Statistic Type], Query AS [Query], DrillDownStatisticId AS [Drill Down Statistic Id], ExpiresAfterNMinutes AS [Expires After N Minutes], WhereCondition AS [Where Condition], LayoutXML AS [Layout XML] FROM [Core].[Statistic]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY Title"
+#End Region
 
     'Filter method that return the Filter Argument class for this business object
     Public Overloads Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
@@ -136,6 +143,16 @@ Partial Public Class Statistic
     End Class
 #End Region
     Partial Public Class FieldNames
+        Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+        Public Const CreatedDateTime As String = "CreatedDateTime"
+        Public Const Description As String = "Description"
+        Public Const DrillDownStatisticId As String = "DrillDownStatisticId"
+        Public Const ExpiresAfterNMinutes As String = "ExpiresAfterNMinutes"
+        Public Const LayoutXml As String = "LayoutXml"
+        Public Const Query As String = "Query"
+        Public Const StatisticType As String = "StatisticType"
+        Public Const Version As String = "Version"
+        Public Const WhereCondition As String = "WhereCondition"
         Public Shared Function ToArray() As String()
             Return New String() {"StatisticId", "Title", Description, Version, StatisticType, Query, DrillDownStatisticId, CreatedDateTime, ConcurTimeStamp, ExpiresAfterNMinutes, WhereCondition, LayoutXml}
         End Function
@@ -314,7 +331,7 @@ Partial Public Class Statistic
                     Else
                         'Get the specified record
                         Dim result = .OpenRecord(Me.StatisticType)
-                        If result.Result <> MethodResult.MethodResultStatus.Success Then
+                        If result.Result <> IMethodResult.MethodResultStatus.Success Then
                             'Opps, record could not be opened
                             mStatisticTy = Nothing
                             Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & result.ErrorMessage)
@@ -376,7 +393,7 @@ Partial Public Class Statistic
                     Else
                         'Get the specified record
                         Dim result = .OpenRecord(Me.DrillDownStatisticId)
-                        If result.Result <> MethodResult.MethodResultStatus.Success Then
+                        If result.Result <> IMethodResult.MethodResultStatus.Success Then
                             'Opps, record could not be opened
                             mDrillDownStatistic = Nothing
                             Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & result.ErrorMessage)
@@ -521,7 +538,7 @@ Partial Public Class Statistic
 #Region "Load Data"
     Public Overrides Function OpenRecord(value As Object) As IMethodResult
         If CType(value, Integer) = 0 Then
-            Return New MethodResult(MethodResult.MethodResultStatus.FailedError, "Unable to open record where Id has not been specified.")
+            Return New MethodResult(IMethodResult.MethodResultStatus.FailedError, "Unable to open record where Id has not been specified.")
         End If
         Dim filterArgs As New FilterArguments
         With filterArgs
@@ -568,9 +585,9 @@ Partial Public Class Statistic
                 Dim returnVal As New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.SaveRecordData(CType(Me, IDataObject), returnVal.ErrorMessage) Then
                     If broadCastEvents Then Me.Broadcast(zalbeRexAction, Me.ID)
-                    returnVal.Result = MethodResult.MethodResultStatus.Success
+                    returnVal.Result = IMethodResult.MethodResultStatus.Success
                 Else
-                    returnVal.Result = MethodResult.MethodResultStatus.FailedDataProvider
+                    returnVal.Result = IMethodResult.MethodResultStatus.FailedDataProvider
                 End If
                 Return returnVal
             Case Else
@@ -584,7 +601,7 @@ Partial Public Class Statistic
                 End If
                 If Not Me.HasChanges Then
                     'No need to save
-                    Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                    Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 End If
                 'Validation with no errors but record fetched from Db does not pass IsDataUnchanged so try save
                 Try
@@ -592,7 +609,7 @@ Partial Public Class Statistic
                     If Data.ExecuteNonQuery(mSysArgs, mDbTransaction, myDbCmd) = 0 Then
                         'No rows changed
                         Me.ReOpenRequired = True
-                        Return New MethodResult(MethodResult.MethodResultStatus.NoRowsChangedUpdateFailed)
+                        Return New MethodResult(IMethodResult.MethodResultStatus.NoRowsChangedUpdateFailed)
                     End If
 
                     'Update the Id of this new record (if it is a new record)
@@ -613,7 +630,7 @@ Partial Public Class Statistic
 
                     Me.OldId = Me.ID
                     Me.mbIsNew = False
-                    SaveRecord.Result = MethodResult.MethodResultStatus.Success
+                    SaveRecord.Result = IMethodResult.MethodResultStatus.Success
                 Catch ex As Exception
                     SaveRecord = New MethodResult("Error Saving Statistic", ex)
                 End Try
@@ -750,7 +767,7 @@ Partial Public Class Statistic
     Public Overrides Function DeleteRecord(value As Object, broadCastEvents As Boolean, ignoreWarnings As Boolean) As IMethodResult
         Dim zalbeRexAction = IObjectEvents.zalbeRexAction.Deleted
         If value.Equals(0) Then
-            Return New MethodResult(MethodResult.MethodResultStatus.FailedError, "Unable to delete " & Me.ClassNameAsWords & " & record where StatisticId has not been specified.")
+            Return New MethodResult(IMethodResult.MethodResultStatus.FailedError, "Unable to delete " & Me.ClassNameAsWords & " & record where StatisticId has not been specified.")
 
         End If
         Select Case Me.mSysArgs.ClientType
@@ -759,22 +776,22 @@ Partial Public Class Statistic
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, Me.EnforceDelete, ret.ErrorMessage) Then
                     'Broadcast that this record has been deleted
                     If broadCastEvents Then Me.Broadcast(zalbeRexAction, Me.ID)
-                    ret.Result = MethodResult.MethodResultStatus.Success
+                    ret.Result = IMethodResult.MethodResultStatus.Success
                 Else
-                    ret.Result = MethodResult.MethodResultStatus.FailedDataProvider
+                    ret.Result = IMethodResult.MethodResultStatus.FailedDataProvider
                 End If
                 Return ret
             Case Else
                 Try
                     'Open the records to be deleted
                     DeleteRecord = Me.OpenRecord(value)
-                    If DeleteRecord.Result <> MethodResult.MethodResultStatus.Success Then Return DeleteRecord
+                    If DeleteRecord.Result <> IMethodResult.MethodResultStatus.Success Then Return DeleteRecord
                     'If the minimum constraints are not passed then exit sub
                     DeleteRecord = Me.DeleteRecordOK(value, True)
-                    If DeleteRecord.Result <> MethodResult.MethodResultStatus.Success Then Return DeleteRecord
+                    If DeleteRecord.Result <> IMethodResult.MethodResultStatus.Success Then Return DeleteRecord
                     'First delete records linked to this one via a Has a relationship
                     DeleteRecord = Me.DeleteChildren(CType(value, Integer), broadCastEvents, ignoreWarnings)
-                    If DeleteRecord.Result <> MethodResult.MethodResultStatus.Success Then Return DeleteRecord
+                    If DeleteRecord.Result <> IMethodResult.MethodResultStatus.Success Then Return DeleteRecord
                     'Delete the record using the Id passed
                     Dim filterArgsByID As New FilterArguments
                     With filterArgsByID
@@ -788,7 +805,7 @@ Partial Public Class Statistic
                     Me.RecordIsDeleted = True
                     Me.DeleteRecordAudit()
                     If broadCastEvents Then Me.Broadcast(zalbeRexAction, value)
-                    Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                    Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
                     If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
@@ -799,14 +816,14 @@ Partial Public Class Statistic
     End Function
 
     Public Overrides Function DeleteRecordOK(value As Object, ignoreWarnings As Boolean) As IMethodResult
-        DeleteRecordOK = New MethodResult(MethodResult.MethodResultStatus.FailedError)
+        DeleteRecordOK = New MethodResult(IMethodResult.MethodResultStatus.FailedError)
         ''If the minimum constraints are not passed then exit sub
         Select Case Me.mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WebClient, ISystemArguments.ClientTypeIndex.Other
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecordOK(CType(Me, IDataObject), value, DeleteRecordOK.ErrorMessage, DeleteRecordOK.WarningMessage, ignoreWarnings) Then
-                    DeleteRecordOK.Result = MethodResult.MethodResultStatus.Success
+                    DeleteRecordOK.Result = IMethodResult.MethodResultStatus.Success
                 Else
-                    DeleteRecordOK.Result = MethodResult.MethodResultStatus.FailedError
+                    DeleteRecordOK.Result = IMethodResult.MethodResultStatus.FailedError
                 End If
                 Return DeleteRecordOK
             Case Else
@@ -823,11 +840,11 @@ Partial Public Class Statistic
                     Return DeleteRecordOK
                 ElseIf ignoreWarnings Then
                     'The record can be deleted
-                    Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                    Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 ElseIf Len(DeleteRecordOK.WarningMessage) > 0 Then
                     Return DeleteRecordOK
                 End If
-                DeleteRecordOK.Result = MethodResult.MethodResultStatus.Success
+                DeleteRecordOK.Result = IMethodResult.MethodResultStatus.Success
                 Return DeleteRecordOK
         End Select
     End Function
@@ -845,8 +862,8 @@ Partial Public Class Statistic
         Try
             'Delete child records from Link Tables, enforcing delete so that ignore warnings is irrelevant
             Dim result1 = New StatisticCanvasLayoutToPanel(Me.mSysArgs, Me.mDbTransaction) With {.EnforceDelete = Me.EnforceDelete}.DeleteRecordsByStatisticId(CType(value, Integer), broadCastEvents, ignoreWarnings)
-            If result1.Result <> MethodResult.MethodResultStatus.Success Then Return result1
-            Return New MethodResult(MethodResult.MethodResultStatus.Success)
+            If result1.Result <> IMethodResult.MethodResultStatus.Success Then Return result1
+            Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
             Return New MethodResult("Error deleting child records for Statistic", ex)
         End Try
@@ -877,11 +894,11 @@ Partial Public Class Statistic
         End If
         Dim obj As New Statistic(Me.mSysArgs, Me.mDbTransaction)
         Dim result = obj.OpenRecord(value)
-        If result.Result <> MethodResult.MethodResultStatus.Success Then Throw New ApplicationException(result.ErrorMessage)
+        If result.Result <> IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException(result.ErrorMessage)
         Dim originalDeletedDate = obj.DeletedDate.AddMinutes(-1)
         obj.DeletedDate = EmptyDateValue
         result = obj.SaveRecord
-        If result.Result <> MethodResult.MethodResultStatus.Success Then Throw New ApplicationException(result.ErrorMessage)
+        If result.Result <> IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException(result.ErrorMessage)
         'Always try to reactivated any child records that were deleted
         Me.ReActivateChildRecords(value, originalDeletedDate)
     End Sub
@@ -1196,6 +1213,7 @@ Partial Public Class Statistic
 
         End With
     End Sub
+    Public Delegate Sub RunQueryHandler(ByVal sender As Object, ByVal e As Dashboard.RequestDataArgs)
     Private Shared mRunQueryHandler As RunQueryHandler 'Allows one other event on hook onto RunQueryHandler to override the report functionality
     Public Shared Property RunQueryOverrideHandler As RunQueryHandler
         Get

@@ -2,6 +2,7 @@ Imports System.ComponentModel
 Imports System.ComponentModel.DataAnnotations
 
 Partial Public Class StatisticBaseFilterIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of StatisticBaseFilter)
 
     Public Sub SetData(queryableItems As IQueryable(Of StatisticBaseFilter))
         _queryableItems = queryableItems

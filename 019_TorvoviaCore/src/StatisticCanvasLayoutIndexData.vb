@@ -1,6 +1,7 @@
 Imports System.ComponentModel
 
 Partial Public Class StatisticCanvasLayoutIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of StatisticCanvasLayout)
 
     Public Sub SetData(queryableItems As IQueryable(Of StatisticCanvasLayout))
         _queryableItems = queryableItems

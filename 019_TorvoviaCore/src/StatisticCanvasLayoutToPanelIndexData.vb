@@ -1,6 +1,7 @@
 Imports System.ComponentModel
 
 Partial Public Class StatisticCanvasLayoutToPanelIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of StatisticCanvasLayoutToPanel)
 
     Public Sub SetData(queryableItems As IQueryable(Of StatisticCanvasLayoutToPanel))
         _queryableItems = queryableItems

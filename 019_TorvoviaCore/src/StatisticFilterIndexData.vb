@@ -2,6 +2,7 @@ Imports System.ComponentModel
 Imports System.ComponentModel.DataAnnotations
 
 Partial Public Class StatisticFilterIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of StatisticFilter)
 
     Public Sub SetData(queryableItems As IQueryable(Of StatisticFilter))
         _queryableItems = queryableItems

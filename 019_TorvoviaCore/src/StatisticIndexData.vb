@@ -1,6 +1,7 @@
 Imports System.ComponentModel
 
 Partial Public Class StatisticIndexData
+  Private _queryableItems As System.Linq.IQueryable(Of Statistic)
 
     Public Sub SetData(queryableItems As IQueryable(Of Statistic))
         _queryableItems = queryableItems

@@ -17,6 +17,13 @@ Imports System.Runtime.Serialization
 <DataContract()>
 Partial Public Class StatisticType
     Inherits BaseBusinessClass
+#Region "Class Constants"
+    Public Const ClassNameToText As String = "Statistic Type"
+    Public Const TABLE_NAME As String = "[Core].[StatisticType]"
+    Public Const DISPLAY_FIELDNAME As String = "StatisticTypeName"
+    Private Const LIST_SQL As String = "SELECT StatisticTypeId, StatisticTypeName AS [Statistic Type Name] FROM [Core].[StatisticType]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY StatisticTypeName"
+#End Region
 
     Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
         Return New FilterArguments
@@ -1134,6 +1141,9 @@ Partial Public Class StatisticType
     End Sub
 
     Partial Public Class FieldNames
+        Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+        Public Const CreatedDateTime As String = "CreatedDateTime"
+        Public Const DeletedDate As String = "DeletedDate"
 
         Public Shared Function ToArray() As String()
             ' These names are what InitDataRow copies and GetFieldNames reports. A new column must

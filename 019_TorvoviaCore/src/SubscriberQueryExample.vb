@@ -3,8 +3,8 @@ Imports System.Runtime.Serialization
 
 Imports Torvovia.Interfaces
 Imports System.Text
-Imports Torvovia.Interfaces.ISystemArguments
-Imports Torvovia.Interfaces.IMethodResult
+Imports ClientTypeIndex = Torvovia.Interfaces.ISystemArguments.ClientTypeIndex
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 Imports Torvovia.Core.FieldMapping
 Imports Dapper.Contrib.Extensions
 Imports System.ComponentModel
@@ -14,6 +14,13 @@ Imports DalvaVanConstants = Torvovia.Interfaces.Constants
 <DataContract()>
 Partial Public Class SubscriberQueryExample
   Inherits BaseBusinessClass
+#Region "Class Constants"
+  Public Const ClassNameToText As String = "Subscriber Query Example"
+  Public Const TABLE_NAME As String = "[Core].[SubscriberQueryExample]"
+  Public Const DISPLAY_FIELDNAME As String = "SubscriberQueryExampleName"
+  Private Const LIST_SQL As String = "SELECT SubscriberQueryExampleId, SubscriberQueryExampleName AS [Subscriber Query Example Name], SubscriberQuery AS [Subscriber Query] FROM [Core].[SubscriberQueryExample]"
+  Private Const LIST_SQL_ORDER_BY As String = " ORDER BY SubscriberQueryExampleName"
+#End Region
 
   'Common functions supporting the IObject Interface
   Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments

@@ -25,6 +25,11 @@ Imports Torvovia.Interfaces
 Partial Public Class Subscription
     Inherits BaseBusinessClass
     Implements IRadSubscription
+#Region "Class Constants"
+    Public Const ClassNameToText As String = "Subscription"
+    Private Const LIST_SQL As String = "SELECT SubscriptionId, SubscriptionName AS [Subscription Name], SubscriptionTypeId AS [Subscription Type Id], RadProcessID AS [Rad Process ID], LogEnabled AS [Log Enabled], Information AS [Information] FROM [Core].[Subscription]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY SubscriptionName"
+#End Region
 
 #Region " Public Properties & Functions "
 
@@ -1443,7 +1448,7 @@ Partial Public Class Subscription
 
     End Function
 
-    Public Property RadProcessID() As Guid
+    Public Property RadProcessID() As Guid Implements IRadSubscription.RadProcessID
         Get
             Return CType(mDataRow(FieldNames.RadProcessID), Guid)
         End Get
@@ -1452,7 +1457,7 @@ Partial Public Class Subscription
         End Set
     End Property
 
-    Public Property LogEnabled() As Boolean
+    Public Property LogEnabled() As Boolean Implements IRadSubscription.LogEnabled
         Get
             Return CBool(mDataRow(FieldNames.LogEnabled))
         End Get
@@ -1461,7 +1466,7 @@ Partial Public Class Subscription
         End Set
     End Property
 
-    Public Overrides ReadOnly Property UniqueDescription() As String
+    Public Overrides ReadOnly Property UniqueDescription() As String Implements IRadSubscription.UniqueDescription
         Get
             Dim sDescription As New StringBuilder
             If sDescription.Length > 0 Then
@@ -1472,7 +1477,7 @@ Partial Public Class Subscription
         End Get
     End Property
 
-    Public Property SubscriptionName() As String
+    Public Property SubscriptionName() As String Implements IRadSubscription.SubscriptionName
         Get
             Return CStr(mDataRow(FieldNames.SubscriptionName))
         End Get
@@ -1489,7 +1494,7 @@ Partial Public Class Subscription
     ''' <param name="broadCastEvents">Broadcast the save to listeners.</param>
     ''' <returns>MethodResult containing status and error information.</returns>
     ''' <remarks></remarks>
-    Public Overrides Function SaveRecord(ByVal broadCastEvents As Boolean) As IMethodResult
+    Public Overrides Function SaveRecord(ByVal broadCastEvents As Boolean) As IMethodResult Implements IRadSubscription.SaveRecord
         Dim action As IObjectEvents.zalbeRexAction
         Dim lMethodResult As IMethodResult = New MethodResult
         If Me.mbIsNew Then

@@ -23,6 +23,13 @@ Imports Torvovia.Interfaces.IObjectEvents.zalbeRexAction
 <DataContract()> _
 Partial Public Class SubscriptionType
     Inherits BaseBusinessClass
+#Region "Class Constants"
+    Public Const ClassNameToText As String = "Subscription Type"
+    Public Const TABLE_NAME As String = "[Core].[SubscriptionType]"
+    Public Const DISPLAY_FIELDNAME As String = "SubscriptionTypeDescription"
+    Private Const LIST_SQL As String = "SELECT SubscriptionTypeId, SubscriptionTypeCode AS [Subscription Type Code], SubscriptionTypeDescription AS [Subscription Type Description] FROM [Core].[SubscriptionType]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY SubscriptionTypeDescription"
+#End Region
 
   Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
     Return New FilterArguments()
@@ -247,7 +254,7 @@ Partial Public Class SubscriptionType
   End Sub
 
   Public Function GetIdByCode(ByVal value As String) As Integer
-    Return GetIdByCode(Of Integer)(value)
+    Return MyBase.GetIdByCode(Of Integer)(value)
   End Function
 
   Public Overrides Function GetFieldNames() As String()
@@ -1109,6 +1116,10 @@ Partial Public Class SubscriptionType
 #End Region
 
   Partial Public Class FieldNames
+      Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+      Public Const CreatedDateTime As String = "CreatedDateTime"
+      Public Const DeletedDate As String = "DeletedDate"
+      Public Const SubscriptionTypeCode As String = "SubscriptionTypeCode"
     Public Shared Function ToArray() As String()
       Return New String() {"SubscriptionTypeId", _
                           SubscriptionTypeCode, _

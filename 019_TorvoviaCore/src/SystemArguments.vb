@@ -40,7 +40,7 @@ Public Class SystemArguments
     ''' <summary>
     ''' Defaults to Desktop unless a web or other head overrides it.
     ''' </summary>
-    Public Property [ClientType] As ISystemArguments.ClientTypeIndex = ISystemArguments.ClientTypeIndex.Desktop Implements ISystemArguments.CLientType
+    Public Property [ClientType] As ISystemArguments.ClientTypeIndex = ISystemArguments.ClientTypeIndex.Windows Implements ISystemArguments.CLientType
     Public Property [IsAdminUser] As Boolean Implements ISystemArguments.IsAdminUser
     Public Property [IsSuperAdminUser] As Boolean Implements ISystemArguments.IsSuperAdminUser
     Public Property [IsTranslator] As Boolean Implements ISystemArguments.IsTranslator
@@ -154,7 +154,7 @@ Public Class SystemArguments
     ''' <summary>
     ''' Write error text to the file specified
     ''' </summary>
-    Function LogErrorToFile(ByVal fileName As String, append As Boolean, errorText As String) As Boolean
+    Function LogErrorToFile(ByVal fileName As String, append As Boolean, errorText As String) As Boolean Implements ISystemArguments.LogErrorToFile
         ' An empty or missing file name returns False straight away and writes nothing to the
         ' event log.
         If String.IsNullOrEmpty(fileName) Then Return False
@@ -260,7 +260,7 @@ Public Class SystemArguments
     ''' Gets the server date server with transactional support.
     ''' </summary>
     ''' <returns>Date.</returns>
-    Function GetServerDate() As DateTime
+    Function GetServerDate() As DateTime Implements ISystemArguments.GetServerDate
         ' The cast makes the call bind to the transaction overload, which then takes its
         ' no-transaction branch.
         Return GetServerDate(CType(Nothing, DbTransaction))
@@ -271,7 +271,7 @@ Public Class SystemArguments
     ''' </summary>
     ''' <param name="transaction">The transaction.</param>
     ''' <returns>Date.</returns>
-    Function GetServerDate(transaction As DbTransaction) As DateTime
+    Function GetServerDate(transaction As DbTransaction) As DateTime Implements ISystemArguments.GetServerDate
         If transaction Is Nothing Then
             ' Without a transaction the query goes through DalvaVanProvider, with the local
             ' DateTime.Now as the second argument, so DalvaVanProvider must be set.

@@ -1,5 +1,4 @@
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.ISystemArguments
 
 ''' <summary>
 ''' A test Internal Process for debugging purposes to test the process settings stored in the DB

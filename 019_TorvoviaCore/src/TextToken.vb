@@ -4,6 +4,13 @@ Imports Dapper
 Imports System.Data.Common
 Partial Public Class TextToken
     Inherits WelteLix.BaseBusinessClass
+#Region "Class Constants"
+    Public Const TABLE_NAME As String = "[Core].[TextToken]"
+    Public Const PRIMARY_KEY_FIELDNAME As String = "TextTokenId"
+    Public Const DISPLAY_FIELDNAME As String = "TextTokenName"
+    Private Const LIST_SQL As String = "SELECT TextTokenId, TextTokenName AS [Text Token Name], ReplacementValue AS [Replacement Value], IsProtected AS [Is Protected], Comments AS [Comments] FROM [Core].[TextToken]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY TextTokenName"
+#End Region
 #Region "Abstract & Overridable Methods"
     Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
         Return New TextToken.FilterArguments
@@ -596,7 +603,7 @@ Partial Public Class TextToken
         Return Me.GetType.Name
     End Function
 
-    Public Sub New(ByVal sysArgs As Interfaces.ISystemArguments, ByRef dbTrans As System.Data.Common.DbTransaction)
+    Public Sub New(ByVal sysArgs As Interfaces.ISystemArguments, Optional ByRef dbTrans As System.Data.Common.DbTransaction = Nothing)
         MyBase.New(sysArgs, dbTrans)
     End Sub
 
@@ -692,6 +699,12 @@ Partial Public Class TextToken
     End Class
 
     Partial Public Class FieldNames
+        Public Const Comments As String = "Comments"
+        Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+        Public Const CreatedDateTime As String = "CreatedDateTime"
+        Public Const DeletedDate As String = "DeletedDate"
+        Public Const IsProtected As String = "IsProtected"
+        Public Const ReplacementValue As String = "ReplacementValue"
 
         Public Shared Function ToArray() As String()
             Dim FieldNameArray() As String = {"TextTokenId", "TextTokenName", ReplacementValue, IsProtected, Comments, DeletedDate, CreatedDateTime, ConcurTimeStamp}

@@ -449,6 +449,10 @@ End Class
 ''' </summary>
 Partial Public Class ObjectWalkerSecurityManager
   Implements IObjectWalkerSecurityManager
+  ''' <summary>
+  ''' The walker that created this manager.
+  ''' </summary>
+  Public ReadOnly Property Parent As ObjectWalker
 
   Private mSysArgs As ISystemArguments
   Public Event SecurityApplied(CurrentObject As Object, PropertyName As String, PropertyValue As Object) Implements IObjectWalkerSecurityManager.SecurityApplied

@@ -12,6 +12,13 @@ Imports Torvovia.Interfaces
 <DataContract()>
 Partial Public Class TranslatableControl
     Inherits BaseBusinessClass
+#Region "Class Constants"
+    Public Const ClassNameToText As String = "Translatable Control"
+    Public Const TABLE_NAME As String = "[Core].[TranslatableControl]"
+    Public Const DISPLAY_FIELDNAME As String = "ControlType"
+    Private Const LIST_SQL As String = "SELECT TranslatableControlID, ControlType AS [Control Type] FROM [Core].[TranslatableControl]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY ControlType"
+#End Region
 
     Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
         Return New FilterArguments
@@ -1273,6 +1280,15 @@ Partial Public Class TranslatableControl
     End Class
 
     Partial Public Class FieldNames
+        Public Const ChildControlsProperty As String = "ChildControlsProperty"
+        Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+        Public Const CreatedDateTime As String = "CreatedDateTime"
+        Public Const EnabledProperty As String = "EnabledProperty"
+        Public Const IsUserControl As String = "IsUserControl"
+        Public Const KeyValueMember As String = "KeyValueMember"
+        Public Const NameProperty As String = "NameProperty"
+        Public Const TextProperty As String = "TextProperty"
+        Public Const VisibleProperty As String = "VisibleProperty"
 
         Public Sub New()
             MyBase.New()

@@ -7,6 +7,7 @@ Imports System.ComponentModel
 ''' But changing from entity/dapper to Enity Framework we no longer need this model
 ''' </summary>
 Partial Public Class TranslationTextIndexData
+    Private _queryableItems As System.Linq.IQueryable(Of TranslationText)
     ''' <summary>
     ''' Only stores the query; nothing runs until PaginatedList is read.
     ''' </summary>
@@ -36,6 +37,7 @@ Partial Public Class TranslationTextIndexData
 End Class
 
 Partial Public Class TranslatableControlIndexData
+    Private _queryableItems As System.Linq.IQueryable(Of TranslatableControl)
     Public Sub SetData(queryableItems As IQueryable(Of TranslatableControl))
         _queryableItems = queryableItems
     End Sub
@@ -53,6 +55,7 @@ Partial Public Class TranslatableControlIndexData
 End Class
 
 Partial Public Class TranslationTypeIndexData
+    Private _queryableItems As System.Linq.IQueryable(Of TranslationType)
     Public Sub SetData(queryableItems As IQueryable(Of TranslationType))
         _queryableItems = queryableItems
     End Sub

@@ -8,6 +8,15 @@ Imports Torvovia.Interfaces
 <DataContract()>
 Partial Public Class TranslationText
     Inherits BaseBusinessClass
+    Private _translationType As TranslationType
+#Region "Class Constants"
+    Private Const SQL_GetEnumMessage As String = "SELECT ReplaceText FROM [Core].[TranslationText] WHERE FindText = @key AND TranslationTypeID = @transTypeId AND IsEnumMessage = 1"
+    Public Const ClassNameToText As String = "Translation Text"
+    Public Const TABLE_NAME As String = "[Core].[TranslationText]"
+    Public Const DISPLAY_FIELDNAME As String = "FindText"
+    Private Const LIST_SQL As String = "SELECT TranslationTextID, FindText AS [Find Text], ReplaceText AS [Replace Text], TranslationTypeID AS [Translation Type ID], IsEnumMessage AS [Is Enum Message] FROM [Core].[TranslationText]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY FindText"
+#End Region
 
     Public Overrides Function CreateInstanceOfFilterArguments() As Interfaces.IFilterArguments
         Return New FilterArguments()
@@ -1082,6 +1091,13 @@ Partial Public Class TranslationText
     ''' Local field names collection class, To object names in code when using constants to specify field names.
     ''' </summary>
     Partial Public Class FieldNames
+        Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
+        Public Const CreatedDateTime As String = "CreatedDateTime"
+        Public Const FindText As String = "FindText"
+        Public Const ID As String = "ID"
+        Public Const IsEnumMessage As String = "IsEnumMessage"
+        Public Const ReplaceText As String = "ReplaceText"
+        Public Const TranslationTypeId As String = "TranslationTypeId"
         Public Sub New()
         End Sub
 

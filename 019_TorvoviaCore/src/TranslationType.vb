@@ -11,6 +11,13 @@ Imports System.ComponentModel.DataAnnotations
 <DataContract>
 Partial Public Class TranslationType
     Inherits Torvovia.Core.BaseBusinessClass
+#Region "Class Constants"
+    Public Const ClassNameToText As String = "Translation Type"
+    Public Const TABLE_NAME As String = "[Core].[TranslationType]"
+    Public Const DISPLAY_FIELDNAME As String = "TranslationTypeDescription"
+    Private Const LIST_SQL As String = "SELECT TranslationTypeID, TranslationTypeDescription AS [Translation Type Description], CultureName AS [Culture Name], TranslatePivotReports AS [Translate Pivot Reports] FROM [Core].[TranslationType]"
+    Private Const LIST_SQL_ORDER_BY As String = " ORDER BY TranslationTypeDescription"
+#End Region
 
     Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
         Return New FilterArguments()

@@ -1141,7 +1141,7 @@ Public NotInheritable Class Util
 	''' </summary>
 	Public Shared Function ConvertPascalCase(str As String) As String
 		Dim i As Integer = 0
-		For Each m As Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(str, "([a-z]{1}[A-Z]{1}|[A-Z]{2}[a-z]{2}|[A-Za-z]{1}\d{1})")
+		For Each m As Global.System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(str, "([a-z]{1}[A-Z]{1}|[A-Z]{2}[a-z]{2}|[A-Za-z]{1}\d{1})")
 			Dim j As Integer = m.Groups(1).Index
 			If str.Length > j Then
 				i = i + 1

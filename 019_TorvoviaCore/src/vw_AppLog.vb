@@ -251,7 +251,7 @@ Public Class vw_AppLog
         ''' example, args("&gt;") = 100 sets an AppLogID filter with operator "&gt;".
         ''' </summary>
         <DisplayName("False"), RadPropertyKey("vw_AppLog", "AppLogID")> _
-        Default Public Property AppLogId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property AppLogId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "AppLogID", 0)
             End Get

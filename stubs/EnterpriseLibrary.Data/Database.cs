@@ -49,6 +49,11 @@ namespace Microsoft.Practices.EnterpriseLibrary.Data
             return name;
         }
 
+        public void AddInParameter(DbCommand command, string name, DbType dbType)
+        {
+            AddInParameter(command, name, dbType, null);
+        }
+
         public void AddInParameter(DbCommand command, string name, DbType dbType, object value)
         {
             AddParameter(command, name, dbType, 0, ParameterDirection.Input, value);

@@ -11,6 +11,12 @@ Public Class BusinessObjectDependant
     ''' </summary>
     ListControl = 0
     CheckedListControl = 1
+    GenericList = ListControl
+    GenericListControl = ListControl
+    Grid = ListControl
+    ListView = ListControl
+    GenericCheckedList = CheckedListControl
+    GenericCheckedListControl = CheckedListControl
   End Enum
 
 

@@ -6,6 +6,8 @@ Public Class ControlGroupProperties
   Enum ControlTypeIndex    'This enumeration matches the contents of the RadProcessControlTypes child table
     RootPanel = 0
     GroupControl = 1
+    GroupCaption = GroupControl
+    LayoutControlGroup = GroupControl
   End Enum
 
   Public Index As Integer

@@ -15,6 +15,21 @@ Public Class ControlProperties
     Undefined = 0
     Required = 1
     UseRange = 2
+    AllowBlanksOrZero = Undefined
+    None = Undefined
+    [String] = Required
+    BasicValidation = Required
+    IsRequiredFieldValid = Required
+    Mandatory = Required
+    MustSupplyAValue = Required
+    NonBlank = Required
+    NonSpaceAlphaNumericString = Required
+    NotNull = Required
+    RequiredField = Required
+    Text = Required
+    TrimString = Required
+    NumericOrDateRange = UseRange
+    Range = UseRange
   End Enum
 
   Public PropertyName As String

@@ -189,6 +189,16 @@ Namespace WelteLix
             Edit
             List
             ReportCriteria
+            All = Edit
+            Group0 = Edit
+            Primary = Edit
+            Properties = Edit
+            FilterPropertyGroup = List
+            Filters = List
+            FindPropertyGroup = List
+            ListFilters = List
+            listview = List
+            lookupview = List
         End Enum
 
         Function GetUISchema(ByVal propertyGroup As PropertyGroupIndex) As List(Of ControlProperties)

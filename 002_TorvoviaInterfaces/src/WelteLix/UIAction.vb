@@ -6,6 +6,12 @@ Public Class UIAction
   Enum SelectModeIndex
     Singular
     Multiple
+    [Single] = Singular
+    SingleRow = Singular
+    SingleSelect = Singular
+    Any = Multiple
+    MultiSelect = Multiple
+    None = Multiple
   End Enum
 
   Public Key As String

@@ -5,7 +5,7 @@ Imports Torvovia.Core.DapperEntityModels
 Namespace DapperBusinessObjects
 
     Partial Public Class AppLogMin
-        Inherits BaseDapperBusinessObject(Of Integer, AppLog)
+        Inherits BaseDapperBusinessObject(Of Integer, DapperEntityModels.AppLog)
 
 #Region " Required Fields "
         ''' <summary>
@@ -86,11 +86,11 @@ Namespace DapperBusinessObjects
 
         Public Sub New(sysArgs As ISystemArguments, Optional dbTrans As Common.DbTransaction = Nothing)
             NewCommon(sysArgs, dbTrans)
-            Model = New AppLog
+            Model = New DapperEntityModels.AppLog
             UsesDeletedDate = False
         End Sub
 
-        Public Overrides Sub SetDefaults(ByRef entityModel As AppLog)
+        Public Overrides Sub SetDefaults(ByRef entityModel As DapperEntityModels.AppLog)
             entityModel.AppLogId = 0
             entityModel.AppLogType = String.Empty
             entityModel.ConcurTimeStamp = Nothing
@@ -106,7 +106,7 @@ Namespace DapperBusinessObjects
         ''' ValidateRecord rejects.
         ''' </summary>
         Public Overrides Sub AddNew()
-            Model = New AppLog
+            Model = New DapperEntityModels.AppLog
             Model.AppLogId = 0
             SetDefaults()
             Model.IsFlagged = False
@@ -204,11 +204,33 @@ Namespace DapperBusinessObjects
         ''' Shadows narrows the return type to AppLog. The cast throws if the base list is of
         ''' another element type.
         ''' </summary>
-        Public Shadows Function FetchList(Optional args As IDapperFilterArguments = Nothing) As IEnumerable(Of AppLog)
-            Return CType(MyBase.FetchList(args), IEnumerable(Of AppLog))
+        Public Shadows Function FetchList(Optional args As IDapperFilterArguments = Nothing) As IEnumerable(Of DapperEntityModels.AppLog)
+            Return CType(MyBase.FetchList(args), IEnumerable(Of DapperEntityModels.AppLog))
         End Function
 
 
+#End Region
+
+#Region " Lists "
+        ''' <summary>
+        ''' The log rows themselves serve as the combo rows.
+        ''' </summary>
+        Public Overrides Function FetchListForComboControl(fargs As IDapperFilterArguments) As IEnumerable(Of Object)
+            Return FetchList(fargs)
+        End Function
+
+        Public Overrides Function PopulateModelFromQueryModel(qm As IDapperQueryModel) As IDapperEntityModel
+            Dim entity As New DapperEntityModels.AppLog
+            SetDefaults(entity)
+            entity.AppLogId = CInt(qm.GetMappedFieldValue("AppLogId").Value)
+            entity.AppLogType = CStr(qm.GetMappedFieldValue("AppLogType").Value)
+            entity.AppLogKey = CStr(qm.GetMappedFieldValue("AppLogKey").Value)
+            entity.AppLogMessage = CStr(qm.GetMappedFieldValue("AppLogMessage").Value)
+            entity.ExecutionTimeSeconds = CDec(qm.GetMappedFieldValue("ExecutionTimeSeconds").Value)
+            entity.IsFlagged = CBool(qm.GetMappedFieldValue("IsFlagged").Value)
+            entity.AppUserID = CInt(qm.GetMappedFieldValue("AppUserID").Value)
+            Return entity
+        End Function
 #End Region
 
 #Region "Read Only Fields"

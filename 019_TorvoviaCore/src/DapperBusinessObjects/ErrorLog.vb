@@ -283,6 +283,27 @@ Namespace DapperBusinessObjects
         End Function
 
 
+        ''' <summary>
+        ''' The list rows (FetchListQuery.Model) serve as the combo rows.
+        ''' </summary>
+        Public Overrides Function FetchListForComboControl(fargs As IDapperFilterArguments) As IEnumerable(Of Object)
+            Return FetchList(fargs)
+        End Function
+
+        Public Overrides Function PopulateModelFromQueryModel(qm As IDapperQueryModel) As IDapperEntityModel
+            Dim entity As New DapperEntityModels.ErrorLog
+            SetDefaults(entity)
+            entity.ErrorLogId = CInt(qm.GetMappedFieldValue("ErrorLogId").Value)
+            entity.ErrorTime = CDate(qm.GetMappedFieldValue("ErrorTime").Value)
+            entity.AppUserId = CInt(qm.GetMappedFieldValue("AppUserId").Value)
+            entity.UserName = CStr(qm.GetMappedFieldValue("UserName").Value)
+            entity.MachineName = CStr(qm.GetMappedFieldValue("MachineName").Value)
+            entity.ApplicationVersion = CStr(qm.GetMappedFieldValue("ApplicationVersion").Value)
+            entity.ExceptionType = CStr(qm.GetMappedFieldValue("ExceptionType").Value)
+            entity.ErrorMessage = CStr(qm.GetMappedFieldValue("ErrorMessage").Value)
+            Return entity
+        End Function
+
 #End Region
 
     End Class

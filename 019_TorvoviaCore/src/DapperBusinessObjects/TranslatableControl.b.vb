@@ -2,6 +2,10 @@ Imports Torvovia.Core.DapperEntityModels
 
 Namespace DapperBusinessObjects
     Partial Public Class TranslatableControl
+#Region "Class Constants"
+        Public Const TABLE_NAME As String = "[Core].[TranslatableControl]"
+        Public Const CLASS_NAME_AS_TEXT As String = "Translatable Control"
+#End Region
 
 #Region "Code Section"
 

@@ -7,7 +7,7 @@ Namespace DapperBusinessObjects
 
 #Region "New Code Section"
 
-        Public Sub New(sysArgs As ISystemArguments, Optional ByVal dbTrans As Data.Common.DbTransaction = Nothing)
+        Public Sub New(sysArgs As ISystemArguments, Optional ByVal dbTrans As Global.System.Data.Common.DbTransaction = Nothing)
             MyBase.New(sysArgs, dbTrans)
 
             ' The constructor does not call SetDefaults, while AddNew does.

@@ -37,16 +37,16 @@ Namespace DapperBusinessObjects
         End Property
 
 
-        Private _translationType As DapperBusinessObjects.TranslationType
+        Private _translationType As Torvovia.Core.TranslationType
 
         ''' <summary>
         ''' Created on first read, then kept in step with Model.TranslationTypeId on every read. A
         ''' type id of -1 gives a blank new type; any other id is opened from the database.
         ''' </summary>
-        Public ReadOnly Property TranslationType As DapperBusinessObjects.TranslationType
+        Public ReadOnly Property TranslationType As Torvovia.Core.TranslationType
             Get
                 If _translationType Is Nothing Then
-                    _translationType = New DapperBusinessObjects.TranslationType(SysArgs, DbTransaction)
+                    _translationType = New Torvovia.Core.TranslationType(SysArgs, DbTransaction)
                     _translationType.AddNew()
                 End If
 

@@ -26,7 +26,7 @@ Namespace DapperQueries
         ''' Raises PropertyChanged with this row as sender. If nothing is subscribed, no handler
         ''' runs.
         ''' </summary>
-        Public Sub RaisePropertyChanged(propertyName As String)
+        Public Sub RaisePropertyChanged(propertyName As String) Implements IDapperQueryModel.RaisePropertyChanged
             RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(propertyName))
         End Sub
 

@@ -6,6 +6,7 @@ Imports Torvovia.Interfaces
 Namespace Ftp
     Partial Public Class FtpFactory
         Private SysArgs As ISystemArguments
+        Private Log As FtpAccessLog
         Private AppUserId As Integer
         Private MachineName As String
         Private ExeName As String

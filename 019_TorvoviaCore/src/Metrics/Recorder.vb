@@ -14,6 +14,7 @@ Namespace Metrics
         Dim Items As List(Of MetricItem)
         Dim ItemCounter As Integer
         Dim WriteToDbAfterNRecordings As Integer
+        Dim AppMetric As ApplicationMetric
 
         Public Sub New(sysArgs As ISystemArguments)
             Me.SysArgs = sysArgs

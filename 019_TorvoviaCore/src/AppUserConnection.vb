@@ -1,0 +1,176 @@
+Imports System.Data.Common
+Imports Torvovia.Interfaces
+
+''' <summary>
+''' A user's connection from a machine: the last action (log in or out), when it happened and any information.
+''' </summary>
+Partial Public Class AppUserConnection
+    Inherits BaseTableBusinessClass
+
+#Region "Class Constants"
+    Public Const ClassNameToText As String = "App User Connection"
+    Public Const TABLE_NAME As String = "[Core].[AppUserConnection]"
+    Public Const PRIMARY_KEY_FIELDNAME As String = "AppUserConnectionId"
+    Public Const DISPLAY_FIELDNAME As String = "MachineName"
+#End Region
+
+#Region "Names"
+    Public Overrides ReadOnly Property TableName As String
+        Get
+            Return TABLE_NAME
+        End Get
+    End Property
+    Public Overrides ReadOnly Property PrimaryKeyFieldName As String
+        Get
+            Return PRIMARY_KEY_FIELDNAME
+        End Get
+    End Property
+    Public Overrides ReadOnly Property DisplayMember As String
+        Get
+            Return DISPLAY_FIELDNAME
+        End Get
+    End Property
+#End Region
+
+#Region "Properties"
+    Public Property AppUserId As Integer
+        Get
+            Return CInt(Data.Nz(mDataRow("AppUserId"), 0))
+        End Get
+        Set(value As Integer)
+            mDataRow("AppUserId") = value
+        End Set
+    End Property
+    Public Property AppUserConnectionActionID As Integer
+        Get
+            Return CInt(Data.Nz(mDataRow("AppUserConnectionActionID"), 0))
+        End Get
+        Set(value As Integer)
+            mDataRow("AppUserConnectionActionID") = value
+        End Set
+    End Property
+    Public Property MachineName As String
+        Get
+            Return CStr(Data.Nz(mDataRow("MachineName"), String.Empty))
+        End Get
+        Set(value As String)
+            mDataRow("MachineName") = value
+        End Set
+    End Property
+    Public Property Dated As Date
+        Get
+            Return CDate(Data.Nz(mDataRow("Dated"), EmptyDateValue))
+        End Get
+        Set(value As Date)
+            mDataRow("Dated") = value
+        End Set
+    End Property
+    Public Property Information As String
+        Get
+            Return CStr(Data.Nz(mDataRow("Information"), String.Empty))
+        End Get
+        Set(value As String)
+            mDataRow("Information") = value
+        End Set
+    End Property
+    Public Property DeletedDate As Date
+        Get
+            Return CDate(Data.Nz(mDataRow("DeletedDate"), EmptyDateValue))
+        End Get
+        Set(value As Date)
+            mDataRow("DeletedDate") = value
+        End Set
+    End Property
+    Public ReadOnly Property CreatedDateTime As Date
+        Get
+            Return CDate(Data.Nz(mDataRow("CreatedDateTime"), Date.MinValue))
+        End Get
+    End Property
+#End Region
+
+#Region "Connections"
+    Public Function ListAsAppUserConnectionsByAppUserID(ByVal appUserId As Integer) As List(Of AppUserConnection)
+        Return ListByField(Of AppUserConnection)("AppUserId", appUserId)
+    End Function
+    Public Function DeleteRecordsByAppUserID(ByVal appUserId As Integer, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As IMethodResult
+        Return DeleteRecordsByField("AppUserId", appUserId, broadCastEvents, ignoreWarnings)
+    End Function
+    ''' <summary>
+    ''' Records a log in of the user from the machine, on the user's row for that machine (added if missing).
+    ''' </summary>
+    Public Function UpdateAppUserConnectionForLogin(ByVal appUserId As Integer, ByVal machineName As String) As IMethodResult
+        Dim existing As AppUserConnection = ListAsAppUserConnectionsByAppUserID(appUserId).FirstOrDefault(Function(c) String.Equals(c.MachineName, machineName, StringComparison.OrdinalIgnoreCase))
+        If existing Is Nothing Then
+            AddNew()
+            Me.AppUserId = appUserId
+            Me.MachineName = machineName
+        Else
+            OpenRecord(existing.ID)
+        End If
+        AppUserConnectionActionID = AppUserConnectionAction.AppUserConnectionActionIndex.Login
+        Dated = mSysArgs.GetServerDate
+        Return SaveRecord(False)
+    End Function
+#End Region
+
+#Region "Data Table"
+    Protected Overrides Sub mDataTableInit()
+        mDataTable = New DataTable(TABLE_NAME)
+        TypedDataSetSupport.AddColumns(mDataTable, TABLE_NAME, PRIMARY_KEY_FIELDNAME, GetType(Integer), "AppUserId", GetType(Integer), "AppUserConnectionActionID", GetType(Integer), "MachineName", GetType(String), "Dated", GetType(Date), "Information", GetType(String), "DeletedDate", GetType(Date), "CreatedDateTime", GetType(Date), "ConcurTimeStamp", GetType(Byte()))
+        mDataTable.Columns("AppUserConnectionId").DefaultValue = 0
+        mDataTable.Columns("AppUserId").DefaultValue = 0
+        mDataTable.Columns("AppUserConnectionActionID").DefaultValue = 0
+        mDataTable.Columns("MachineName").DefaultValue = String.Empty
+        mDataTable.Columns("Dated").DefaultValue = EmptyDateValue
+        mDataTable.Columns("Information").DefaultValue = String.Empty
+        mDataTable.Columns("DeletedDate").DefaultValue = EmptyDateValue
+    End Sub
+#End Region
+
+#Region "Constructors"
+    Public Sub New(ByVal sysArgs As ISystemArguments)
+        MyBase.New(sysArgs, Nothing)
+    End Sub
+    Public Sub New(ByVal sysArgs As ISystemArguments, ByVal transaction As DbTransaction)
+        MyBase.New(sysArgs, transaction)
+    End Sub
+#End Region
+
+#Region "FilterArguments"
+    Public Class FilterArguments
+        Inherits BaseFilterArguments
+        Public Property AppUserId(Optional ByVal arithOperator As String = "=") As Integer
+            Get
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "AppUserId", 0)
+            End Get
+            Set(value As Integer)
+                SetFilter(TABLE_NAME, "AppUserId", DbType.Int32, value, arithOperator)
+            End Set
+        End Property
+        Public Property AppUserConnectionActionID(Optional ByVal arithOperator As String = "=") As Integer
+            Get
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "AppUserConnectionActionID", 0)
+            End Get
+            Set(value As Integer)
+                SetFilter(TABLE_NAME, "AppUserConnectionActionID", DbType.Int32, value, arithOperator)
+            End Set
+        End Property
+        Public Property MachineName(Optional ByVal arithOperator As String = "=") As String
+            Get
+                Return GetFilterValue(Of String)(TABLE_NAME, "MachineName", String.Empty)
+            End Get
+            Set(value As String)
+                SetFilter(TABLE_NAME, "MachineName", DbType.String, value, arithOperator)
+            End Set
+        End Property
+        Public Property DeletedDate(Optional ByVal arithOperator As String = "=") As Date
+            Get
+                Return GetFilterValue(Of Date)(TABLE_NAME, "DeletedDate", Nothing)
+            End Get
+            Set(value As Date)
+                SetFilter(TABLE_NAME, "DeletedDate", DbType.DateTime, value, arithOperator)
+            End Set
+        End Property
+    End Class
+#End Region
+End Class

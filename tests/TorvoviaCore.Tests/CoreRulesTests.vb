@@ -1,0 +1,84 @@
+Imports System.Collections.Generic
+Imports Torvovia.Core
+Imports Torvovia.Interfaces
+Imports Xunit
+
+''' <summary>
+''' Rules of Torvovia.Core that need no database: filter arguments to SQL, ISO dates, check digits,
+''' field-name parsing and the connection-string encryption.
+''' </summary>
+Public Class CoreRulesTests
+
+    <Fact>
+    Public Sub FilterParametersBecomeAParameterisedWhere()
+        Dim filters As New List(Of IFilterParameter) From {
+            New FilterParameter("Status", DbType.Int32, New List(Of Integer) From {1, 2}),
+            New FilterParameter("T", "Name", DbType.String, "x", "<>"),
+            New FilterParameter("Deleted", True),
+            New FilterParameter("Code", DbType.String, New List(Of String) From {"a"}, "<>")}
+
+        Assert.Equal(" WHERE ([Status] IN ( @Status0, @Status1)) AND (T.[Name] <> @Name) AND ([Deleted] IS NULL) AND ([Code] NOT IN ( @Code0))",
+                     Torvovia.Core.Data.CreateWhereFromArrayList(filters))
+    End Sub
+
+    <Fact>
+    Public Sub FilterWhereSkipsEmptyListsAndNumbersOnlyBoundParameters()
+        Dim filters As New List(Of IFilterParameter) From {
+            New FilterParameter("Status", DbType.Int32, New List(Of Integer)),
+            New FilterParameter("Deleted", False),
+            New FilterParameter("A", DbType.Int32, 5),
+            New FilterParameter("B", DbType.Int32, 6, ">")}
+
+        Assert.Equal(" WHERE ([Deleted] IS NOT NULL) OR ([A] = @p1) OR ([B] > @p2)", Torvovia.Core.Data.CreateWhereFromArrayList(filters, "OR", True))
+        Assert.Equal(String.Empty, Torvovia.Core.Data.CreateWhereFromArrayList(New List(Of IFilterParameter)))
+        Assert.Throws(Of ArgumentException)(Function() Torvovia.Core.Data.CreateWhereFromArrayList(
+            New List(Of IFilterParameter) From {New FilterParameter("S", DbType.Int32, New List(Of Integer) From {1})}, "AND", True))
+    End Sub
+
+    <Fact>
+    Public Sub IsoDatesFollowIso8601WeekRules()
+        ' 1 Jan 2022 is a Saturday in week 52 of ISO year 2021; 30 Dec 2024 is a Monday in week 1 of 2025;
+        ' 3 Jan 2021 is a Sunday in week 53 of 2020.
+        Assert.Equal(2021, ISODate.ToISOYear(New Date(2022, 1, 1)))
+        Assert.Equal(2025, ISODate.ToISOYear(New Date(2024, 12, 30)))
+        Assert.Equal(1, ISODate.ToISOWeek(New Date(2024, 12, 30), True))
+        Assert.Equal(7, ISODate.ToISODay(New Date(2021, 1, 3)))
+        Assert.Equal(53UI, ISODate.GetIso8601WeekOfYear(New Date(2021, 1, 3)))
+        Assert.Equal(2020UI, ISODate.GetIso8601Year(New Date(2021, 1, 3)))
+        Assert.Equal(New Date(2024, 12, 30), New ISODate(2025, 1, 1).ToDate())
+        Assert.Equal(53, ISODate.ISOWeeksPerYear(2020))
+        Assert.Equal(52, ISODate.ISOWeeksPerYear(2021))
+    End Sub
+
+    <Fact>
+    Public Sub Mod11CheckDigitIsAppendedAndVerified()
+        Assert.Equal("0000000012", CheckDigit.CalculateMod11CheckDigitFor10DigitNumber("1"))
+        Assert.True(CheckDigit.Mod11_IsOkay("0000000012"))
+        Assert.False(CheckDigit.Mod11_IsOkay("0000000013"))
+        Assert.Throws(Of ArgumentException)(Function() CheckDigit.CalculateMod11CheckDigitFor10DigitNumber("1234567890"))
+    End Sub
+
+    <Fact>
+    Public Sub FieldNameValuesParseOnTheFirstSeparator()
+        Dim parser As New FieldNameValueParser("a=1, b = x=y")
+        Assert.Equal("1", parser("a"))
+        Assert.Equal("x=y", parser("b"))
+        Assert.Equal("", parser("missing"))
+        parser("a") = "2"
+        Dim reparsed As New FieldNameValueParser(parser.ToString())
+        Assert.Equal("2", reparsed("a"))
+        Assert.Equal("x=y", reparsed("b"))
+    End Sub
+
+    <Fact>
+    Public Sub ConnectionStringEncryptionRoundTrips()
+        Const plain As String = "Data Source=127.0.0.1,1433;Initial Catalog=DorleZa;User ID=sa;Password=p+w"
+        Dim secret As String = RadEncrypt.SimpleEncrypt(RadEncrypt.EncryptMethodIndex.ConnectionString, plain)
+        Assert.NotEqual(plain, secret)
+        Assert.Equal(plain, RadEncrypt.SimpleDecrypt(RadEncrypt.EncryptMethodIndex.ConnectionString, secret))
+        ' A "+" that came through a URL as a space still decrypts.
+        Assert.Equal(plain, RadEncrypt.SimpleDecrypt(RadEncrypt.EncryptMethodIndex.ConnectionString, secret.Replace("+", " ")))
+        Assert.NotEqual(secret, RadEncrypt.SimpleEncrypt(RadEncrypt.EncryptMethodIndex.UserName, plain))
+    End Sub
+
+End Class

@@ -91,7 +91,7 @@ Public Class BaseReportPortrait
         Me.XrPictureBoxLogo.Image = mSysArgs.CoreApp.CompanyLogo
     End Sub
 
-    Public ReadOnly Property Logo() As DevExpress.XtraReports.UI.XRPictureBox Implements Interfaces.IRadReport.Logo
+    Public ReadOnly Property Logo() As DevExpress.XtraReports.UI.XRPictureBox
         Get
             Return Me.XrPictureBoxLogo
         End Get

@@ -642,6 +642,7 @@ namespace DevExpress.XtraReports.UI
         public void LoadLayout(Stream stream) { LayoutXml.Load(this, XDocument.Load(stream)); }
         public void LoadLayout(string path) { LayoutXml.Load(this, XDocument.Load(path)); }
         public void LoadLayoutFromXml(Stream stream) { LoadLayout(stream); }
+        public void LoadLayoutFromXml(Stream stream, bool loadState) { LoadLayout(stream); }
         public void LoadLayoutFromXml(string path) { LoadLayout(path); }
         public static XtraReport FromFile(string path, bool loadState) { var r = new XtraReport(); r.LoadLayout(path); return r; }
 

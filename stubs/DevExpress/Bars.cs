@@ -145,6 +145,7 @@ namespace DevExpress.XtraBars
     {
         bool isChecked;
         public BarCheckItem() { }
+        public BarCheckItem(BarManager manager) : this(manager, false) { }
         public BarCheckItem(BarManager manager, bool check) { Manager = manager; isChecked = check; }
         public bool Checked { get => isChecked; set { if (isChecked == value) return; isChecked = value; foreach (var v in Views) { if (v is ToolStripButton b) b.Checked = value; else if (v is ToolStripMenuItem m) m.Checked = value; } CheckedChanged?.Invoke(this, new ItemClickEventArgs(this, null)); } }
         public bool BindableChecked { get => Checked; set => Checked = value; }
@@ -491,6 +492,7 @@ namespace DevExpress.XtraBars.Ribbon
         public bool Visible { get; set; } = true;
         public bool AllowTextClipping { get; set; } = true;
         public bool ShowCaptionButton { get; set; } = true;
+        public ImageCollectionImageOptions ImageOptions { get; } = new ImageCollectionImageOptions();
         internal readonly LinksInfo Links = new LinksInfo();
         public BarItemLinkCollection ItemLinks { get; }
     }
@@ -533,6 +535,9 @@ namespace DevExpress.XtraBars.Ribbon
         public bool ShowQatLocationSelector { get; set; } = true;
         public RibbonOptionsPageCategories OptionsPageCategories { get; } = new RibbonOptionsPageCategories();
         public RibbonQuickAccessToolbar Toolbar { get; } = new RibbonQuickAccessToolbar();
+        public XtraEditors.Repository.RepositoryItemCollection RepositoryItems { get; } = new XtraEditors.Repository.RepositoryItemCollection();
+        public DefaultBoolean TransparentEditorsMode { get; set; }
+        public bool AutoHideEmptyItems { get; set; }
         protected override void OnCreateControl()
         {
             base.OnCreateControl();
@@ -547,7 +552,7 @@ namespace DevExpress.XtraBars.Ribbon
     public class RibbonQuickAccessToolbar { public bool ShowCustomizeItem { get; set; } = true; public BarItemLinkCollection ItemLinks { get; } = new BarItemLinkCollection(new LinksInfo()); }
     public class RibbonBarItems : BarItems { internal RibbonBarItems() : base(null) { } }
     public class RibbonStatusBar : Control { public RibbonControl Ribbon { get; set; } public BarItemLinkCollection ItemLinks { get; } = new BarItemLinkCollection(new LinksInfo()); }
-    public class ApplicationMenu : PopupMenu { public ApplicationMenu() { } public ApplicationMenu(IContainer container) : base(container) { } }
+    public class ApplicationMenu : PopupMenu { public ApplicationMenu() { } public ApplicationMenu(IContainer container) : base(container) { } public bool ShowRightPane { get; set; } }
     public class RibbonForm : XtraEditors.XtraForm { public RibbonControl Ribbon { get; set; } }
 }
 
@@ -602,7 +607,7 @@ namespace DevExpress.XtraBars.Docking
         public void DockTo(DockingStyle style) => Dock = style;
         public void MakeFloat() { }
     }
-    public class DockPanelImageOptions { public Image Image { get; set; } public Utils.Svg.SvgImage SvgImage { get; set; } }
+    public class DockPanelImageOptions { public Image Image { get; set; } public Utils.Svg.SvgImage SvgImage { get; set; } public int ImageIndex { get; set; } = -1; }
     public class DockPanelOptions { public bool ShowCloseButton { get; set; } = true; public bool ShowAutoHideButton { get; set; } = true; public bool ShowMaximizeButton { get; set; } = true; public bool FloatOnDblClick { get; set; } = true; public bool AllowFloating { get; set; } = true; }
 
     public class DockPanelCollection : List<DockPanel> { public DockPanel this[string name] => this.FirstOrDefault(p => p.Name == name || p.Text == name); }
@@ -674,6 +679,8 @@ namespace DevExpress.XtraBars.Navigation
         readonly FlowLayoutPanel headers = new FlowLayoutPanel { Dock = DockStyle.Top, Height = 26 };
         NavigationPageBase selected;
         public TabPane() { Controls.Add(headers); }
+        public BarItemAppearances AppearanceButton { get; } = new BarItemAppearances();
+        public Size RegularSize { get => Size; set => Size = value; }
         public List<NavigationPageBase> Pages { get; } = new List<NavigationPageBase>();
         public NavigationPageBase SelectedPage { get => selected; set => Select(value); }
         public int SelectedPageIndex { get => Pages.IndexOf(selected); set => Select(value >= 0 && value < Pages.Count ? Pages[value] : null); }
@@ -683,13 +690,15 @@ namespace DevExpress.XtraBars.Navigation
             if (page == selected) return;
             var old = selected; selected = page;
             foreach (var p in Pages) p.Visible = p == page;
+            // The selected page's header button takes the Pressed appearance's font style.
+            foreach (Button b in headers.Controls) b.Font = b.Tag == page && AppearanceButton.Pressed.Options.UseFont ? new Font(b.Font, AppearanceButton.Pressed.FontStyleDelta) : headers.Font;
             SelectedPageChanged?.Invoke(this, new SelectedPageChangedEventArgs(old, page));
         }
         protected override void OnCreateControl()
         {
             base.OnCreateControl();
             headers.Controls.Clear();
-            foreach (var p in Pages) { var page = p; var b = new Button { Text = p.Caption, AutoSize = true }; b.Click += (s, e) => Select(page); headers.Controls.Add(b); if (p.Parent != this) Controls.Add(p); p.Dock = DockStyle.Fill; p.BringToFront(); }
+            foreach (var p in Pages) { var page = p; var b = new Button { Text = p.Caption, AutoSize = true, Tag = p }; b.Click += (s, e) => Select(page); headers.Controls.Add(b); if (p.Parent != this) Controls.Add(p); p.Dock = DockStyle.Fill; p.BringToFront(); }
             Select(selected ?? Pages.FirstOrDefault());
         }
         public void BeginInit() { }

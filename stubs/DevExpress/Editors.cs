@@ -144,7 +144,7 @@ namespace DevExpress.XtraEditors
         }
     }
 
-    public class PanelControl : Panel, ISupportInitialize
+    public class PanelControl : Utils.Controls.PanelBase, ISupportInitialize
     {
         BorderStyles border;
         public PanelControl() { Appearance.Changed += (s, e) => Appearance.ApplyTo(this); }
@@ -347,7 +347,7 @@ namespace DevExpress.XtraEditors
         public void Reset() => EditValue = null;
         public void SendKey(object message, KeyPressEventArgs e) { }
         protected bool Validate() { var e = new CancelEventArgs(); OnValidating(e); if (!e.Cancel) OnValidated(EventArgs.Empty); return !e.Cancel; }
-        protected override void OnEnter(EventArgs e) { base.OnEnter(e); if (Inner != null && Inner.CanFocus && !Inner.Focused) Inner.Focus(); }
+        protected override void OnEnter(EventArgs e) { base.OnEnter(e); properties.RaiseEnter(this); if (Inner != null && Inner.CanFocus && !Inner.Focused) Inner.Focus(); }
         protected override void OnCreateControl()
         {
             base.OnCreateControl();
@@ -1143,6 +1143,11 @@ namespace DevExpress.XtraEditors
         public void BeginInit() { }
         public void EndInit() { }
     }
+}
+
+namespace DevExpress.Utils.Controls
+{
+    public class PanelBase : Panel { }
 }
 
 namespace DevExpress.Utils.Html

@@ -331,10 +331,12 @@ namespace DevExpress.XtraEditors.Repository
         public event EventHandler EditValueChanged;
         public event ChangingEventHandler EditValueChanging;
         public event EventHandler Click;
+        public event EventHandler Enter;
         public event CustomDisplayTextEventHandler CustomDisplayText;
         internal void RaiseEditValueChanged(object sender) => EditValueChanged?.Invoke(sender, EventArgs.Empty);
         internal bool RaiseEditValueChanging(object sender, ChangingEventArgs e) { EditValueChanging?.Invoke(sender, e); return !e.Cancel; }
         internal void RaiseClick(object sender) => Click?.Invoke(sender, EventArgs.Empty);
+        internal void RaiseEnter(object sender) => Enter?.Invoke(sender, EventArgs.Empty);
         public virtual string GetDisplayText(object editValue)
         {
             var text = DisplayFormat.GetDisplayText(editValue);

@@ -67,8 +67,9 @@ namespace DevExpress.XtraWizard
             Controls.Add(buttons);
             back.Click += (s, e) => Move(-1, PrevClick);
             next.Click += (s, e) => Move(1, NextClick);
-            finish.Click += (s, e) => { var a = new WizardCommandButtonClickEventArgs(selected); FinishClick?.Invoke(this, a); if (!a.Handled) FindForm()?.Close(); };
-            cancel.Click += (s, e) => { var a = new CancelEventArgs(); CancelClick?.Invoke(this, a); if (!a.Cancel) FindForm()?.Close(); };
+            // Finish and Cancel close the window by themselves only when it is shown modally.
+            finish.Click += (s, e) => { var a = new CancelEventArgs(); FinishClick?.Invoke(this, a); var f = FindForm(); if (!a.Cancel && f != null && f.Modal) f.Close(); };
+            cancel.Click += (s, e) => { var a = new CancelEventArgs(); CancelClick?.Invoke(this, a); var f = FindForm(); if (!a.Cancel && f != null && f.Modal) f.Close(); };
             Dock = DockStyle.Fill;
         }
         public WizardPageCollection Pages { get; } = new WizardPageCollection();
@@ -79,7 +80,7 @@ namespace DevExpress.XtraWizard
         public string CancelText { get => cancel.Text; set => cancel.Text = value; }
         public event WizardCommandButtonClickEventHandler NextClick;
         public event WizardCommandButtonClickEventHandler PrevClick;
-        public event WizardCommandButtonClickEventHandler FinishClick;
+        public event CancelEventHandler FinishClick;
         public event CancelEventHandler CancelClick;
         public event WizardPageChangedEventHandler SelectedPageChanged;
         public event WizardPageChangingEventHandler SelectedPageChanging;

@@ -14,6 +14,8 @@ using DevExpress.Utils.Menu;
 
 namespace DevExpress.XtraPivotGrid
 {
+    public class AsyncOperationResult { public AsyncOperationResult(Exception exception) { Exception = exception; } public Exception Exception { get; } }
+    public delegate void AsyncCompletedHandler(AsyncOperationResult result);
     public enum PivotArea { RowArea, ColumnArea, FilterArea, DataArea }
     public enum PivotGroupInterval { Default, Date, DateDay, DateDayOfWeek, DateDayOfYear, DateWeekOfMonth, DateWeekOfYear, DateMonth, DateQuarter, DateYear, YearAge, MonthAge, WeekAge, DayAge, Alphabetical, Numeric, Hour, Custom, DateHour, DateHourMinute, DateHourMinuteSecond, DateMonthYear, DateQuarterYear, Minute, Second, DateFull }
     public enum UnboundExpressionMode { Default, DataSource, UseSummaryValues, UseAggregateFunctions }
@@ -235,6 +237,13 @@ namespace DevExpress.XtraPivotGrid
         public void BeginUpdate() => updateCount++;
         public void EndUpdate() { if (updateCount > 0) updateCount--; RefreshData(); }
         public void EndUpdateAsync() => EndUpdate();
+        // Ends the update on the caller's thread and then reports to the callback, with any exception the update threw.
+        public void EndUpdateAsync(AsyncCompletedHandler completed)
+        {
+            Exception error = null;
+            try { EndUpdate(); } catch (Exception ex) { error = ex; }
+            completed?.Invoke(new AsyncOperationResult(error));
+        }
         public void BeginInit() => updateCount++;
         public void EndInit() => EndUpdate();
         public void RefreshData()

@@ -114,6 +114,7 @@ namespace DevExpress.Utils
         public ToolTipControlInfo() { }
         public ToolTipControlInfo(object obj, string text) { Object = obj; Text = text; }
         public ToolTipControlInfo(object obj, string text, string title) : this(obj, text) { Title = title; }
+        public ToolTipControlInfo(object obj, string text, string title, ToolTipIconType iconType) : this(obj, text, title) { IconType = iconType; }
         public object Object { get; set; }
         public string Text { get; set; }
         public string Title { get; set; }
@@ -183,6 +184,18 @@ namespace DevExpress.Utils
         public void ShowHint(string text) => ShowHint(text, Cursor.Position);
         public void ShowHint(string text, Point location) { var f = Form.ActiveForm; if (f != null) tip.Show(text, f, f.PointToClient(location), 3000); }
         public void ShowHint(ToolTipControlInfo info) { if (info != null) ShowHint(info.Text, Cursor.Position); }
+        // Shows the hint beside the control: above it for the Top locations, otherwise below it.
+        public void ShowHint(string text, Control control, ToolTipLocation location)
+        {
+            if (control == null) { ShowHint(text); return; }
+            tip.Show(text ?? "", control, new Point(0, location.ToString().StartsWith("Top") ? -control.Height : control.Height), 3000);
+        }
+        public void ShowHint(ToolTipControllerShowEventArgs e, Control control)
+        {
+            if (e == null) return;
+            tip.ToolTipTitle = e.Title ?? ""; SetToolTipIconType(control, e.IconType);
+            ShowHint(e.ToolTip ?? e.SuperTip?.ToString(), control, e.ToolTipLocation);
+        }
         public void HideHint() { var f = Form.ActiveForm; if (f != null) tip.Hide(f); }
         protected override void Dispose(bool disposing) { if (disposing) tip.Dispose(); base.Dispose(disposing); }
     }
@@ -360,6 +373,8 @@ namespace DevExpress.Utils.Svg
         public double Height { get; set; } = 16;
         public static SvgImage FromFile(string path) => new SvgImage { Uri = path };
         public static SvgImage FromStream(System.IO.Stream stream) => new SvgImage();
+        public byte[] Data { get; private set; }
+        public static implicit operator SvgImage(byte[] data) => data == null ? null : new SvgImage { Data = data };
         public Image Render(object palette) => new Bitmap((int)Width, (int)Height);
     }
 }

@@ -10,7 +10,7 @@ Public Class RadListFilterAttribute
                  Optional ByVal isPartOfCompositeKey As Boolean = False, Optional ByVal getAll As Boolean = False,
                  Optional ByVal nullValue As Object = Nothing)
     Me.IsListFilter = enableFilteringOnClass
-    Me.NotDerivedFromClass = notDerivedFromClass
+    Me.IgnoreValue = notDerivedFromClass
     Me.IsMultiSelectList = isMultiSelectList
     Me.DefaultValue = defaultValue
     Me.IsPartOfCompositeKey = isPartOfCompositeKey
@@ -19,7 +19,8 @@ Public Class RadListFilterAttribute
   End Sub
 
   Public ReadOnly Property IsListFilter As Boolean
-  Public ReadOnly Property NotDerivedFromClass As Object
+  ''' <summary>The filter value that means "no filter" (the second argument).</summary>
+  Public ReadOnly Property IgnoreValue As Object
   Public ReadOnly Property IsMultiSelectList As Boolean
   Public ReadOnly Property DefaultValue As Object
   Public ReadOnly Property IsPartOfCompositeKey As Boolean

@@ -2,7 +2,7 @@
 ''' Ties a property to the table and field it is stored in, and optionally to the name of the
 ''' control that edits it.
 ''' </summary>
-<AttributeUsage(AttributeTargets.Property, AllowMultiple:=False, Inherited:=True)>
+<AttributeUsage(AttributeTargets.Property Or AttributeTargets.Field Or AttributeTargets.ReturnValue, AllowMultiple:=False, Inherited:=True)>
 Public Class RadPropertyKey
   Inherits Attribute
 

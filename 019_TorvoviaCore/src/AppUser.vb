@@ -2420,7 +2420,7 @@ Partial Public Class AppUser
         Public Const CreatedDateTime As String = "CreatedDateTime"
         Public Const DeletedDate As String = "DeletedDate"
         Public Const EmailAddress As String = "EmailAddress"
-        Public Const ID As String = "ID"
+        Public Const ID As String = "AppUserId"
         Public Const IsLdapUser As String = "IsLdapUser"
         Public Const IsProtected As String = "IsProtected"
         Public Const LastLoginAttempt As String = "LastLoginAttempt"

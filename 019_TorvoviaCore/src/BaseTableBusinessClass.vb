@@ -115,6 +115,20 @@ Public MustInherit Class BaseTableBusinessClass
     Public Overrides Function FetchListForComboControl(ByVal filterArgs As IFilterArguments) As DataTable
         Return FetchListForComboControl(filterArgs, $"SELECT {PrimaryKeyFieldName} AS [ID], {DisplayMember} AS [Name] FROM {TableName}", Data.CreateWhereFromArrayList(filterArgs), $" ORDER BY {DisplayMember}", String.Empty)
     End Function
+    ''' <summary>
+    ''' Records not deleted before the date, for a combo (see FetchListForComboControl).
+    ''' </summary>
+    Public Function FetchListForComboControlByDeletedDate(ByVal value As Date) As DataTable
+        Dim filterArgs As New FilterArguments
+        filterArgs.SetFilter(TableName, DeletedDateFieldName, DbType.DateTime, value, ">=")
+        Return FetchListForComboControl(filterArgs)
+    End Function
+    ''' <summary>
+    ''' True when no other row of the grid's table holds the row's display value.
+    ''' </summary>
+    Public Overridable Function FetchListTestUnique(ByVal datTable As DataTable, ByVal row As DataRow) As Boolean
+        Return Data.IsRecordUniqueInDataTable(datTable, row, GetMappedFieldNames({DisplayMember}))
+    End Function
     Public Overrides Function FetchDataSet(ByVal fetchName As String, ByVal filterArgs As IFilterArguments) As DataSet
         Dim ds As New DataSet(fetchName)
         ds.Tables.Add(CType(FetchList(filterArgs), DataTable))

@@ -416,14 +416,17 @@ CREATE TABLE [Core].[Statistic] (
 GO
 CREATE TABLE [Core].[StatisticBaseFilter] (
   [StatisticBaseFilterId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [StatisticBaseFilterName] NVARCHAR(100) DEFAULT '',
+  [StatisticId] INT DEFAULT 0, [Description] NVARCHAR(255) DEFAULT '',
   [TableName] NVARCHAR(255) DEFAULT '', [FieldName] NVARCHAR(255) DEFAULT '', [FilterSQLDataTypeId] INT DEFAULT 0,
+  [UserCanSpecify] BIT DEFAULT 0, [LookUpTableName] NVARCHAR(255) DEFAULT '', [LookUpValueFieldName] NVARCHAR(255) DEFAULT '',
+  [LookUpDisplayFieldName] NVARCHAR(255) DEFAULT '',
   [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
   [ConcurTimeStamp] ROWVERSION NOT NULL
 )
 GO
 CREATE TABLE [Core].[StatisticFilter] (
   [StatisticFilterId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [StatisticId] INT DEFAULT 0,
-  [StatisticBaseFilterId] INT DEFAULT 0, [FilterOperatorId] INT DEFAULT 0, [Value] NVARCHAR(MAX) DEFAULT '',
+  [StatisticBaseFilterId] INT DEFAULT 0, [FilterOperatorId] INT DEFAULT 0, [Value] NVARCHAR(MAX) DEFAULT '', [Description] NVARCHAR(MAX) DEFAULT '',
   [AppUserId] INT DEFAULT 0, [UserCanSpecify] BIT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
   [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
 )

@@ -120,6 +120,9 @@ Partial Public Class ObjectSecurityMap
     Public Function ListAsObjectSecurityMapsByObjectSecurityGroupId(ByVal objectSecurityGroupId As Integer) As List(Of ObjectSecurityMap)
         Return ListByField(Of ObjectSecurityMap)("ObjectSecurityGroupId", objectSecurityGroupId, Now)
     End Function
+    Public Function ListAsObjectSecurityMapsByObjectSecurityId(ByVal objectSecurityId As Integer) As List(Of ObjectSecurityMap)
+        Return ListByField(Of ObjectSecurityMap)("ObjectSecurityId", objectSecurityId, Now)
+    End Function
     Public Function ListAsObjectSecurityMapsByObjectSecurityGroupIdAndPropertyName(ByVal objectSecurityGroupId As Integer, ByVal propertyName As String) As List(Of ObjectSecurityMap)
         Return ListAsObjectSecurityMapsByObjectSecurityGroupId(objectSecurityGroupId).Where(Function(m) String.IsNullOrEmpty(propertyName) OrElse m.PropertyName = propertyName).ToList
     End Function

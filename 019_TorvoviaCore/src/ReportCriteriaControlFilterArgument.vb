@@ -74,12 +74,12 @@ Partial Public Class ReportCriteriaControlFilterArgument
             mDataRow("AppUserGroupId") = value
         End Set
     End Property
-    Public Property FilterArgumentsXml As String
+    Public Property SettingsXml As String
         Get
-            Return CStr(Data.Nz(mDataRow("FilterArgumentsXml"), String.Empty))
+            Return CStr(Data.Nz(mDataRow("SettingsXml"), String.Empty))
         End Get
         Set(value As String)
-            mDataRow("FilterArgumentsXml") = value
+            mDataRow("SettingsXml") = value
         End Set
     End Property
     Public Property GridLayoutXml As String
@@ -96,6 +96,30 @@ Partial Public Class ReportCriteriaControlFilterArgument
         End Get
         Set(value As String)
             mDataRow("PivotGridLayoutXml") = value
+        End Set
+    End Property
+    Public Property AppUserOwnerId As Integer
+        Get
+            Return CInt(Data.Nz(mDataRow("AppUserOwnerId"), 0))
+        End Get
+        Set(value As Integer)
+            mDataRow("AppUserOwnerId") = value
+        End Set
+    End Property
+    Public Property Locked As Boolean
+        Get
+            Return CBool(Data.Nz(mDataRow("Locked"), False))
+        End Get
+        Set(value As Boolean)
+            mDataRow("Locked") = value
+        End Set
+    End Property
+    Public Property DateLastModified As Date
+        Get
+            Return CDate(Data.Nz(mDataRow("DateLastModified"), EmptyDateValue))
+        End Get
+        Set(value As Date)
+            mDataRow("DateLastModified") = value
         End Set
     End Property
     Public Property DeletedDate As Date
@@ -118,19 +142,37 @@ Partial Public Class ReportCriteriaControlFilterArgument
     ''' Stores the criteria's filter arguments as xml.
     ''' </summary>
     Public Sub SetFilterArgs(ByVal filterArgs As IFilterArguments)
-        FilterArgumentsXml = If(filterArgs Is Nothing, String.Empty, filterArgs.SaveToXML())
+        SettingsXml = If(filterArgs Is Nothing, String.Empty, filterArgs.SaveToXML())
     End Sub
     ''' <summary>
     ''' The stored filter arguments, or Nothing when none are stored.
     ''' </summary>
-    Public Function GetReportArguments() As Torvovia.Core.FilterArguments
-        Return BaseFilterArguments.LoadFromXML(FilterArgumentsXml)
+    Public Function GetFilterArgs() As Torvovia.Core.FilterArguments
+        Return BaseFilterArguments.LoadFromXML(SettingsXml)
+    End Function
+#End Region
+
+#Region "Access"
+    ''' <summary>
+    ''' Unlocked criteria may be changed by anyone; locked ones only by their owner or an administrator.
+    ''' </summary>
+    Public Function IsCurrentUserAllowedToEdit() As Boolean
+        Return Not Locked OrElse AppUserOwnerId = CInt(mSysArgs.AppUserId) OrElse mSysArgs.IsAdminUser
     End Function
 #End Region
 
 #Region "Lists"
     Public Function ListAsReportCriteriaControlFilterArgumentsByReportCriteriaControlId(ByVal reportCriteriaControlId As Guid, ByVal deletedAfter As Date) As List(Of ReportCriteriaControlFilterArgument)
         Return ListByField(Of ReportCriteriaControlFilterArgument)("ReportCriteriaControlID", reportCriteriaControlId, deletedAfter)
+    End Function
+    Public Function FetchListForComboControlByReportCriteriaControlId(ByVal reportCriteriaControlId As Guid, ByVal deletedDate As Date) As DataTable
+        Dim filterArgs As New FilterArguments
+        filterArgs.ReportCriteriaControlID = reportCriteriaControlId
+        filterArgs.DeletedDate(">=") = deletedDate
+        Return FetchListForComboControl(filterArgs)
+    End Function
+    Public Overrides Function FetchListTestUnique(ByVal datTable As DataTable, ByVal row As DataRow) As Boolean
+        Return Data.IsRecordUniqueInDataTable(datTable, row, GetMappedFieldNames({"ReportCriteriaControlID", DISPLAY_FIELDNAME}))
     End Function
     Public Function RecordCountByReportCriteriaControlId(ByVal reportCriteriaControlId As Guid, ByVal deletedAfter As Date) As Integer
         Return RecordCountByField("ReportCriteriaControlID", reportCriteriaControlId, deletedAfter)
@@ -140,16 +182,19 @@ Partial Public Class ReportCriteriaControlFilterArgument
 #Region "Data Table"
     Protected Overrides Sub mDataTableInit()
         mDataTable = New DataTable(TABLE_NAME)
-        TypedDataSetSupport.AddColumns(mDataTable, TABLE_NAME, PRIMARY_KEY_FIELDNAME, GetType(Guid), "ReportCriteriaControlID", GetType(Guid), "CriteriaName", GetType(String), "CriteriaDescription", GetType(String), "AppUserId", GetType(Integer), "AppUserGroupId", GetType(Integer), "FilterArgumentsXml", GetType(String), "GridLayoutXml", GetType(String), "PivotGridLayoutXml", GetType(String), "DeletedDate", GetType(Date), "CreatedDateTime", GetType(Date), "ConcurTimeStamp", GetType(Byte()))
+        TypedDataSetSupport.AddColumns(mDataTable, TABLE_NAME, PRIMARY_KEY_FIELDNAME, GetType(Guid), "ReportCriteriaControlID", GetType(Guid), "CriteriaName", GetType(String), "CriteriaDescription", GetType(String), "AppUserId", GetType(Integer), "AppUserGroupId", GetType(Integer), "SettingsXml", GetType(String), "GridLayoutXml", GetType(String), "PivotGridLayoutXml", GetType(String), "AppUserOwnerId", GetType(Integer), "Locked", GetType(Boolean), "DateLastModified", GetType(Date), "DeletedDate", GetType(Date), "CreatedDateTime", GetType(Date), "ConcurTimeStamp", GetType(Byte()))
         mDataTable.Columns("ReportCriteriaControlFilterArgumentID").DefaultValue = Guid.Empty
         mDataTable.Columns("ReportCriteriaControlID").DefaultValue = Guid.Empty
         mDataTable.Columns("CriteriaName").DefaultValue = String.Empty
         mDataTable.Columns("CriteriaDescription").DefaultValue = String.Empty
         mDataTable.Columns("AppUserId").DefaultValue = 0
         mDataTable.Columns("AppUserGroupId").DefaultValue = 0
-        mDataTable.Columns("FilterArgumentsXml").DefaultValue = String.Empty
+        mDataTable.Columns("SettingsXml").DefaultValue = String.Empty
         mDataTable.Columns("GridLayoutXml").DefaultValue = String.Empty
         mDataTable.Columns("PivotGridLayoutXml").DefaultValue = String.Empty
+        mDataTable.Columns("AppUserOwnerId").DefaultValue = 0
+        mDataTable.Columns("Locked").DefaultValue = False
+        mDataTable.Columns("DateLastModified").DefaultValue = EmptyDateValue
         mDataTable.Columns("DeletedDate").DefaultValue = EmptyDateValue
     End Sub
 #End Region

@@ -57,6 +57,15 @@ Partial Public Class ScheduleProcess
             mDataRow("SubscriptionId") = value
         End Set
     End Property
+    ''' <summary>
+    ''' Set by the subscription wizard: the subscription is not saved yet, so ValidateRecord does not require it.
+    ''' </summary>
+    Public Property ValidateForWizard As Boolean
+    Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
+        Dim errors As List(Of IValidateRecordResult) = MyBase.ValidateRecord()
+        If Not ValidateForWizard AndAlso SubscriptionId = 0 Then errors.Add(New ValidateRecordResult("SubscriptionId", "Subscription must be specified."))
+        Return errors
+    End Function
     Private mSubscription As Subscription
     ''' <summary>
     ''' The subscription run by this process, reopened when SubscriptionId has changed.

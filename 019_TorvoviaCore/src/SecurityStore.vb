@@ -11,6 +11,8 @@ Public Class SecurityStore
     Private mSecurityRows As DataTable
     Private ReadOnly mLoadedParentTypeNames As New HashSet(Of String)
     Private mAllLoadedForAppUserId As Integer = -1
+    Private mSecurityObjects As DataTable
+    Private mGroupMaps As DataTable
 
     Public Sub New(ByVal sysArgs As ISystemArguments)
         mSysArgs = sysArgs
@@ -60,6 +62,99 @@ Public Class SecurityStore
         Next
         Return result
     End Function
+
+#Region "Security View"
+    ''' <summary>
+    ''' Loads every security object, so that the form security view can look them up by name.
+    ''' </summary>
+    Public Sub LoadSecurityObjects()
+        Using cmd As DbCommand = mSysArgs.Db.GetSqlStringCommand("SELECT ObjectSecurityId, ObjectSecurityName, AssemblyName, ParentName, ChildName, KeyName, InheritingName FROM [Core].[ObjectSecurity]")
+            mSecurityObjects = Data.ExecuteDataTable(mSysArgs, Nothing, cmd)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Loads the live maps (Hidden/Disabled) of the security group; group 0 loads none.
+    ''' </summary>
+    Public Sub LoadSecurityObjectsForSecurityGroup(ByVal objectSecurityGroupId As Integer)
+        Using cmd As DbCommand = mSysArgs.Db.GetSqlStringCommand("SELECT ObjectSecurityGroupId, ObjectSecurityId, PropertyName FROM [Core].[ObjectSecurityMap] WHERE DeletedDate > GETDATE() AND ObjectSecurityGroupId = @ObjectSecurityGroupId")
+            mSysArgs.Db.AddInParameter(cmd, "@ObjectSecurityGroupId", DbType.Int32, objectSecurityGroupId)
+            mGroupMaps = Data.ExecuteDataTable(mSysArgs, Nothing, cmd)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The id of the security object of the control; 0 when there is none.
+    ''' </summary>
+    Public Function GetObjectSecurityIdForAssemblyParentAndChild(ByVal assemblyName As String, ByVal parentName As String, ByVal childName As String, ByVal keyName As String, ByVal inheritingName As String) As Integer
+        If mSecurityObjects Is Nothing Then LoadSecurityObjects()
+        Dim row As DataRow = mSecurityObjects.Rows.Cast(Of DataRow).FirstOrDefault(Function(r) Text(r, "AssemblyName") = If(assemblyName, "") AndAlso Text(r, "ParentName") = If(parentName, "") AndAlso
+            Text(r, "ChildName") = If(childName, "") AndAlso Text(r, "KeyName") = If(keyName, "") AndAlso Text(r, "InheritingName") = If(inheritingName, ""))
+        Return If(row Is Nothing, 0, CInt(row("ObjectSecurityId")))
+    End Function
+
+    Public Function SecurityObjectRecordExists(ByVal objectSecurityId As Integer) As Boolean
+        Return FindSecurityObject(objectSecurityId) IsNot Nothing
+    End Function
+
+    Public Function GetSecurityObjectName(ByVal objectSecurityId As Integer) As String
+        Dim row As DataRow = FindSecurityObject(objectSecurityId)
+        Return If(row Is Nothing, String.Empty, Text(row, "ObjectSecurityName"))
+    End Function
+
+    ''' <summary>
+    ''' True when the loaded group maps the security object with the property (Hidden or Disabled).
+    ''' </summary>
+    Public Function SecurityGroupRecordExistsForPropertyName(ByVal objectSecurityGroupId As Integer, ByVal objectSecurityId As Integer, ByVal propertyName As String) As Boolean
+        If mGroupMaps Is Nothing Then LoadSecurityObjectsForSecurityGroup(objectSecurityGroupId)
+        Return FindGroupMaps(objectSecurityGroupId, objectSecurityId, propertyName).Any
+    End Function
+
+    Public Sub AddSecurityItemToCache(ByVal objectSecurity As ObjectSecurity)
+        If FindSecurityObject(CInt(objectSecurity.ID)) IsNot Nothing Then Exit Sub
+        With objectSecurity
+            mSecurityObjects.Rows.Add(.ID, .ObjectSecurityName, .AssemblyName, .ParentName, .ChildName, .KeyName, .InheritingName)
+        End With
+    End Sub
+
+    Public Sub AddObjectSecurityMapToCache(ByVal objectSecurityMap As ObjectSecurityMap)
+        With objectSecurityMap
+            If mGroupMaps Is Nothing Then LoadSecurityObjectsForSecurityGroup(.ObjectSecurityGroupId)
+            If Not FindGroupMaps(.ObjectSecurityGroupId, .ObjectSecurityId, .PropertyName).Any Then mGroupMaps.Rows.Add(.ObjectSecurityGroupId, .ObjectSecurityId, .PropertyName)
+        End With
+    End Sub
+
+    Public Sub RemoveObjectSecurityMapFromCache(ByVal objectSecurityGroupId As Integer, ByVal objectSecurityId As Integer, ByVal propertyName As String)
+        If mGroupMaps Is Nothing Then Exit Sub
+        For Each r As DataRow In FindGroupMaps(objectSecurityGroupId, objectSecurityId, propertyName).ToList
+            mGroupMaps.Rows.Remove(r)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Releases everything the store holds.
+    ''' </summary>
+    Public Sub Close()
+        mSecurityRows = Nothing
+        mSecurityObjects = Nothing
+        mGroupMaps = Nothing
+        mLoadedParentTypeNames.Clear()
+        mAllLoadedForAppUserId = -1
+    End Sub
+
+    Private Function FindSecurityObject(ByVal objectSecurityId As Integer) As DataRow
+        If mSecurityObjects Is Nothing Then LoadSecurityObjects()
+        Return mSecurityObjects.Rows.Cast(Of DataRow).FirstOrDefault(Function(r) CInt(r("ObjectSecurityId")) = objectSecurityId)
+    End Function
+
+    Private Function FindGroupMaps(ByVal objectSecurityGroupId As Integer, ByVal objectSecurityId As Integer, ByVal propertyName As String) As IEnumerable(Of DataRow)
+        Return mGroupMaps.Rows.Cast(Of DataRow).Where(Function(r) CInt(r("ObjectSecurityGroupId")) = objectSecurityGroupId AndAlso CInt(r("ObjectSecurityId")) = objectSecurityId AndAlso Text(r, "PropertyName") = propertyName)
+    End Function
+
+    Private Shared Function Text(ByVal row As DataRow, ByVal columnName As String) As String
+        Return CStr(Data.Nz(row(columnName), ""))
+    End Function
+#End Region
 
     Private Function LoadRows(ByVal where As String, ByVal appUserId As Integer, ByVal parentTypeName As String) As DataTable
         Using cmd As DbCommand = mSysArgs.Db.GetSqlStringCommand(ObjectSecurityMap.SQL_SECURITY_ROWS & where)

@@ -49,7 +49,7 @@ Partial Public Class StatisticBaseFilter
             mDataRow("Description") = value
         End Set
     End Property
-    Public Property FilterTableName As String
+    Public Property FullTableName As String
         Get
             Return CStr(Data.Nz(mDataRow("TableName"), String.Empty))
         End Get
@@ -81,6 +81,30 @@ Partial Public Class StatisticBaseFilter
             mDataRow("UserCanSpecify") = value
         End Set
     End Property
+    Public Property LookUpTableName As String
+        Get
+            Return CStr(Data.Nz(mDataRow("LookUpTableName"), String.Empty))
+        End Get
+        Set(value As String)
+            mDataRow("LookUpTableName") = value
+        End Set
+    End Property
+    Public Property LookUpValueFieldName As String
+        Get
+            Return CStr(Data.Nz(mDataRow("LookUpValueFieldName"), String.Empty))
+        End Get
+        Set(value As String)
+            mDataRow("LookUpValueFieldName") = value
+        End Set
+    End Property
+    Public Property LookUpDisplayFieldName As String
+        Get
+            Return CStr(Data.Nz(mDataRow("LookUpDisplayFieldName"), String.Empty))
+        End Get
+        Set(value As String)
+            mDataRow("LookUpDisplayFieldName") = value
+        End Set
+    End Property
     Public Property DeletedDate As Date
         Get
             Return CDate(Data.Nz(mDataRow("DeletedDate"), EmptyDateValue))
@@ -100,6 +124,9 @@ Partial Public Class StatisticBaseFilter
     Public Function ListAsStatisticBaseFiltersByFilterSQLDataTypeId(ByVal filterSQLDataTypeId As Integer, ByVal deletedAfter As Date) As List(Of StatisticBaseFilter)
         Return ListByField(Of StatisticBaseFilter)("FilterSQLDataTypeId", filterSQLDataTypeId, deletedAfter)
     End Function
+    Public Function ListAsStatisticBaseFiltersByStatisticIdAndUserCanSpecify(ByVal statisticId As Integer, ByVal userCanSpecify As Boolean) As List(Of StatisticBaseFilter)
+        Return ListByField(Of StatisticBaseFilter)("StatisticId", statisticId, Now).Where(Function(f) f.UserCanSpecify = userCanSpecify).ToList
+    End Function
     Public Function RecordCountByFilterSQLDataTypeId(ByVal filterSQLDataTypeId As Integer, ByVal deletedAfter As Date) As Integer
         Return RecordCountByField("FilterSQLDataTypeId", filterSQLDataTypeId, deletedAfter)
     End Function
@@ -108,7 +135,7 @@ Partial Public Class StatisticBaseFilter
 #Region "Data Table"
     Protected Overrides Sub mDataTableInit()
         mDataTable = New DataTable(TABLE_NAME)
-        TypedDataSetSupport.AddColumns(mDataTable, TABLE_NAME, PRIMARY_KEY_FIELDNAME, GetType(Integer), "StatisticId", GetType(Integer), "Description", GetType(String), "TableName", GetType(String), "FieldName", GetType(String), "FilterSQLDataTypeId", GetType(Integer), "UserCanSpecify", GetType(Boolean), "DeletedDate", GetType(Date), "CreatedDateTime", GetType(Date), "ConcurTimeStamp", GetType(Byte()))
+        TypedDataSetSupport.AddColumns(mDataTable, TABLE_NAME, PRIMARY_KEY_FIELDNAME, GetType(Integer), "StatisticId", GetType(Integer), "Description", GetType(String), "TableName", GetType(String), "FieldName", GetType(String), "FilterSQLDataTypeId", GetType(Integer), "UserCanSpecify", GetType(Boolean), "LookUpTableName", GetType(String), "LookUpValueFieldName", GetType(String), "LookUpDisplayFieldName", GetType(String), "DeletedDate", GetType(Date), "CreatedDateTime", GetType(Date), "ConcurTimeStamp", GetType(Byte()))
         mDataTable.Columns("StatisticBaseFilterId").DefaultValue = 0
         mDataTable.Columns("StatisticId").DefaultValue = 0
         mDataTable.Columns("Description").DefaultValue = String.Empty
@@ -116,6 +143,9 @@ Partial Public Class StatisticBaseFilter
         mDataTable.Columns("FieldName").DefaultValue = String.Empty
         mDataTable.Columns("FilterSQLDataTypeId").DefaultValue = 0
         mDataTable.Columns("UserCanSpecify").DefaultValue = False
+        mDataTable.Columns("LookUpTableName").DefaultValue = String.Empty
+        mDataTable.Columns("LookUpValueFieldName").DefaultValue = String.Empty
+        mDataTable.Columns("LookUpDisplayFieldName").DefaultValue = String.Empty
         mDataTable.Columns("DeletedDate").DefaultValue = EmptyDateValue
     End Sub
 #End Region

@@ -49,12 +49,12 @@ Partial Public Class StatisticCanvasLayout
             mDataRow("AppUserId") = value
         End Set
     End Property
-    Public Property LayoutXml As String
+    Public Property Layout As String
         Get
-            Return CStr(Data.Nz(mDataRow("LayoutXml"), String.Empty))
+            Return CStr(Data.Nz(mDataRow("Layout"), String.Empty))
         End Get
         Set(value As String)
-            mDataRow("LayoutXml") = value
+            mDataRow("Layout") = value
         End Set
     End Property
     Public Property DeletedDate As Date
@@ -72,14 +72,28 @@ Partial Public Class StatisticCanvasLayout
     End Property
 #End Region
 
+#Region "Lists"
+    ''' <summary>
+    ''' Opens the user's live layout; NoRecord when the user has none.
+    ''' </summary>
+    Public Function OpenRecordByAppUserId(ByVal appUserId As Integer) As IMethodResult
+        Dim layout As StatisticCanvasLayout = ListByField(Of StatisticCanvasLayout)("AppUserId", appUserId, Now).FirstOrDefault
+        If layout Is Nothing Then
+            AddNew()
+            Return New MethodResult(IMethodResult.MethodResultStatus.NoRecord)
+        End If
+        Return OpenRecord(layout.ID)
+    End Function
+#End Region
+
 #Region "Data Table"
     Protected Overrides Sub mDataTableInit()
         mDataTable = New DataTable(TABLE_NAME)
-        TypedDataSetSupport.AddColumns(mDataTable, TABLE_NAME, PRIMARY_KEY_FIELDNAME, GetType(Integer), "StatisticCanvasLayoutName", GetType(String), "AppUserId", GetType(Integer), "LayoutXml", GetType(String), "DeletedDate", GetType(Date), "CreatedDateTime", GetType(Date), "ConcurTimeStamp", GetType(Byte()))
+        TypedDataSetSupport.AddColumns(mDataTable, TABLE_NAME, PRIMARY_KEY_FIELDNAME, GetType(Integer), "StatisticCanvasLayoutName", GetType(String), "AppUserId", GetType(Integer), "Layout", GetType(String), "DeletedDate", GetType(Date), "CreatedDateTime", GetType(Date), "ConcurTimeStamp", GetType(Byte()))
         mDataTable.Columns("StatisticCanvasLayoutId").DefaultValue = 0
         mDataTable.Columns("StatisticCanvasLayoutName").DefaultValue = String.Empty
         mDataTable.Columns("AppUserId").DefaultValue = 0
-        mDataTable.Columns("LayoutXml").DefaultValue = String.Empty
+        mDataTable.Columns("Layout").DefaultValue = String.Empty
         mDataTable.Columns("DeletedDate").DefaultValue = EmptyDateValue
     End Sub
 #End Region

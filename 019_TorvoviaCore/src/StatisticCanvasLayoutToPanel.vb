@@ -49,12 +49,12 @@ Partial Public Class StatisticCanvasLayoutToPanel
             mDataRow("StatisticId") = value
         End Set
     End Property
-    Public Property DrillDownStatisticId As Integer
+    Public Property PanelName As String
         Get
-            Return CInt(Data.Nz(mDataRow("DrillDownStatisticId"), 0))
+            Return CStr(Data.Nz(mDataRow("PanelName"), String.Empty))
         End Get
-        Set(value As Integer)
-            mDataRow("DrillDownStatisticId") = value
+        Set(value As String)
+            mDataRow("PanelName") = value
         End Set
     End Property
     Public Property Pinned As Boolean
@@ -63,14 +63,6 @@ Partial Public Class StatisticCanvasLayoutToPanel
         End Get
         Set(value As Boolean)
             mDataRow("Pinned") = value
-        End Set
-    End Property
-    Public Property DeletedDate As Date
-        Get
-            Return CDate(Data.Nz(mDataRow("DeletedDate"), EmptyDateValue))
-        End Get
-        Set(value As Date)
-            mDataRow("DeletedDate") = value
         End Set
     End Property
     Public ReadOnly Property CreatedDateTime As Date
@@ -82,7 +74,13 @@ Partial Public Class StatisticCanvasLayoutToPanel
 
 #Region "Lists"
     Public Function ListAsStatisticCanvasLayoutToPanelsByStatisticId(ByVal statisticId As Integer) As List(Of StatisticCanvasLayoutToPanel)
-        Return ListByField(Of StatisticCanvasLayoutToPanel)("StatisticId", statisticId, Now)
+        Return ListByField(Of StatisticCanvasLayoutToPanel)("StatisticId", statisticId)
+    End Function
+    Public Function ListAsStatisticCanvasLayoutToPanelsByStatisticCanvasLayoutId(ByVal statisticCanvasLayoutId As Integer) As List(Of StatisticCanvasLayoutToPanel)
+        Return ListByField(Of StatisticCanvasLayoutToPanel)("StatisticCanvasLayoutId", statisticCanvasLayoutId)
+    End Function
+    Public Function DeleteRecordsByStatisticCanvasLayoutId(ByVal statisticCanvasLayoutId As Integer, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As IMethodResult
+        Return DeleteRecordsByField("StatisticCanvasLayoutId", statisticCanvasLayoutId, broadCastEvents, ignoreWarnings)
     End Function
     Public Function DeleteRecordsByStatisticId(ByVal statisticId As Integer, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As IMethodResult
         Return DeleteRecordsByField("StatisticId", statisticId, broadCastEvents, ignoreWarnings)
@@ -92,13 +90,12 @@ Partial Public Class StatisticCanvasLayoutToPanel
 #Region "Data Table"
     Protected Overrides Sub mDataTableInit()
         mDataTable = New DataTable(TABLE_NAME)
-        TypedDataSetSupport.AddColumns(mDataTable, TABLE_NAME, PRIMARY_KEY_FIELDNAME, GetType(Integer), "StatisticCanvasLayoutId", GetType(Integer), "StatisticId", GetType(Integer), "DrillDownStatisticId", GetType(Integer), "Pinned", GetType(Boolean), "DeletedDate", GetType(Date), "CreatedDateTime", GetType(Date), "ConcurTimeStamp", GetType(Byte()))
+        TypedDataSetSupport.AddColumns(mDataTable, TABLE_NAME, PRIMARY_KEY_FIELDNAME, GetType(Integer), "StatisticCanvasLayoutId", GetType(Integer), "StatisticId", GetType(Integer), "PanelName", GetType(String), "Pinned", GetType(Boolean), "CreatedDateTime", GetType(Date), "ConcurTimeStamp", GetType(Byte()))
         mDataTable.Columns("StatisticCanvasLayoutToPanelId").DefaultValue = 0
         mDataTable.Columns("StatisticCanvasLayoutId").DefaultValue = 0
         mDataTable.Columns("StatisticId").DefaultValue = 0
-        mDataTable.Columns("DrillDownStatisticId").DefaultValue = 0
+        mDataTable.Columns("PanelName").DefaultValue = String.Empty
         mDataTable.Columns("Pinned").DefaultValue = False
-        mDataTable.Columns("DeletedDate").DefaultValue = EmptyDateValue
     End Sub
 #End Region
 
@@ -128,14 +125,6 @@ Partial Public Class StatisticCanvasLayoutToPanel
             End Get
             Set(value As Integer)
                 SetFilter(TABLE_NAME, "StatisticId", DbType.Int32, value, arithOperator)
-            End Set
-        End Property
-        Public Property DeletedDate(Optional ByVal arithOperator As String = "=") As Date
-            Get
-                Return GetFilterValue(Of Date)(TABLE_NAME, "DeletedDate", Nothing)
-            End Get
-            Set(value As Date)
-                SetFilter(TABLE_NAME, "DeletedDate", DbType.DateTime, value, arithOperator)
             End Set
         End Property
     End Class

@@ -73,6 +73,14 @@ Partial Public Class StatisticFilter
             mDataRow("Value") = value
         End Set
     End Property
+    Public Property Description As String
+        Get
+            Return CStr(Data.Nz(mDataRow("Description"), String.Empty))
+        End Get
+        Set(value As String)
+            mDataRow("Description") = value
+        End Set
+    End Property
     Public Property DeletedDate As Date
         Get
             Return CDate(Data.Nz(mDataRow("DeletedDate"), EmptyDateValue))
@@ -127,13 +135,14 @@ Partial Public Class StatisticFilter
 #Region "Data Table"
     Protected Overrides Sub mDataTableInit()
         mDataTable = New DataTable(TABLE_NAME)
-        TypedDataSetSupport.AddColumns(mDataTable, TABLE_NAME, PRIMARY_KEY_FIELDNAME, GetType(Integer), "StatisticId", GetType(Integer), "StatisticBaseFilterId", GetType(Integer), "FilterOperatorId", GetType(Integer), "AppUserId", GetType(Integer), "Value", GetType(String), "DeletedDate", GetType(Date), "CreatedDateTime", GetType(Date), "ConcurTimeStamp", GetType(Byte()))
+        TypedDataSetSupport.AddColumns(mDataTable, TABLE_NAME, PRIMARY_KEY_FIELDNAME, GetType(Integer), "StatisticId", GetType(Integer), "StatisticBaseFilterId", GetType(Integer), "FilterOperatorId", GetType(Integer), "AppUserId", GetType(Integer), "Value", GetType(String), "Description", GetType(String), "DeletedDate", GetType(Date), "CreatedDateTime", GetType(Date), "ConcurTimeStamp", GetType(Byte()))
         mDataTable.Columns("StatisticFilterId").DefaultValue = 0
         mDataTable.Columns("StatisticId").DefaultValue = 0
         mDataTable.Columns("StatisticBaseFilterId").DefaultValue = 0
         mDataTable.Columns("FilterOperatorId").DefaultValue = 0
         mDataTable.Columns("AppUserId").DefaultValue = 0
         mDataTable.Columns("Value").DefaultValue = String.Empty
+        mDataTable.Columns("Description").DefaultValue = String.Empty
         mDataTable.Columns("DeletedDate").DefaultValue = EmptyDateValue
     End Sub
 #End Region

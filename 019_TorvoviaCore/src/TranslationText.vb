@@ -1094,7 +1094,7 @@ Partial Public Class TranslationText
         Public Const ConcurTimeStamp As String = "ConcurTimeStamp"
         Public Const CreatedDateTime As String = "CreatedDateTime"
         Public Const FindText As String = "FindText"
-        Public Const ID As String = "ID"
+        Public Const ID As String = "TranslationTextID"
         Public Const IsEnumMessage As String = "IsEnumMessage"
         Public Const ReplaceText As String = "ReplaceText"
         Public Const TranslationTypeId As String = "TranslationTypeId"

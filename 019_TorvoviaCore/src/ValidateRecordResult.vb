@@ -33,4 +33,12 @@ Public Class ValidateRecordResult
         Return text
     End Function
 
+    ''' <summary>
+    ''' Adds the results of another validation to the list (nothing when either is missing).
+    ''' </summary>
+    Public Shared Sub AppendErrors(ByVal errors As List(Of IValidateRecordResult), ByVal moreErrors As List(Of IValidateRecordResult))
+        If errors Is Nothing OrElse moreErrors Is Nothing Then Exit Sub
+        errors.AddRange(moreErrors)
+    End Sub
+
 End Class

@@ -84,6 +84,7 @@ namespace SqlServerStandIn
                 case 0x63: case 0x23: t.Length = Int(); Pos += 5; t.SqlName = t.Code == 0x63 ? "ntext" : "text"; break;
                 case 0x22: t.Length = Int(); t.SqlName = "image"; break;
                 case 0xF1: if (Byte() != 0) { BVarChar(); BVarChar(); Unicode(UShort()); } t.Length = -1; t.SqlName = "xml"; break;
+                case 0x62: t.Length = Int(); t.SqlName = "sql_variant"; break;
                 default: throw new SqlError(8016, "The incoming RPC parameter type 0x" + t.Code.ToString("X2") + " is not supported by the SQL Server stand-in.");
             }
             return t;
@@ -113,9 +114,14 @@ namespace SqlServerStandIn
                 case 0x30: case 0x32: case 0x34: case 0x38: case 0x7F: case 0x3B: case 0x3E: case 0x3A: case 0x3D: case 0x3C: case 0x7A:
                     d = Bytes(t.Length); break;
                 case 0x1F: d = null; break;
+                case 0x62: return Variant();
                 default: { int n = Byte(); d = n == 0 ? null : Bytes(n); break; }
             }
-            if (d == null) return DBNull.Value;
+            return d == null ? DBNull.Value : Decode(t, d);
+        }
+
+        private static object Decode(TdsType t, byte[] d)
+        {
             switch (t.SqlName)
             {
                 case "nvarchar": case "nchar": case "ntext": case "xml": return Encoding.Unicode.GetString(d);
@@ -151,6 +157,22 @@ namespace SqlServerStandIn
                     }
             }
             return DBNull.Value;
+        }
+
+        /// <summary>A sql_variant value: its base type with that type's properties, then the data.</summary>
+        private object Variant()
+        {
+            int n = Int();
+            if (n == 0) return DBNull.Value;
+            int start = Pos;
+            byte code = Byte(); int props = Byte();
+            TdsType t;
+            if (code == 0x6A || code == 0x6C) { t = TdsType.Decimal(Byte(), 0); t.Scale = Byte(); }
+            else if (code == 0x24) t = TdsType.Guid();
+            else { var inner = new TdsReader(_b, start + 1); _b[start + 1] = code; t = inner.TypeInfo(); }
+            Pos = start + 2 + props;
+            t.Length = n - 2 - props;
+            return Decode(t, Bytes(t.Length));
         }
 
         private static long Scaled(byte[] d, int at, int len, int scale)

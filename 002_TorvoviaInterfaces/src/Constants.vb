@@ -228,6 +228,14 @@ Public Class Constants
     PedominantDayOfWeekInMonth = DaySelect
   End Enum
 
+  ''' <summary>
+  ''' Stored as OutputSubscription.DeliveryStatusId; new output subscriptions start NotDelivered.
+  ''' </summary>
+  Enum DeliveryStatusIndex
+    NotDelivered = 1
+    NextRun = 2
+  End Enum
+
 #End Region
 
 #Region "Application"

@@ -1,5 +1,4 @@
 using Microsoft.VisualBasic.CompilerServices;
-using Torvovia.Core.Registry;
 using Torvovia.Core.RegistryWrappers;
 
 namespace DorleZa.RegistryWrappers

@@ -46,8 +46,8 @@ namespace DorleZa.RegistryWrappers {
     }
 
     public int StickyColour {
-      get { return Conversions.ToInteger(GetValue(SECTION_General, KET_stickyColour, 0.ToString())); }
-      set { SetValue(SECTION_General, KET_stickyColour, value.ToString()); }
+      get { return Conversions.ToInteger(GetValue(SECTION_General, KEY_stickyColour, 0.ToString())); }
+      set { SetValue(SECTION_General, KEY_stickyColour, value.ToString()); }
     }
 
 

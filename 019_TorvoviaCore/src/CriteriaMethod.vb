@@ -17,6 +17,14 @@ Partial Public Class CriteriaMethod
     Private Const LIST_SQL_ORDER_BY As String = " ORDER BY CriteriaMethodName"
 #End Region
 
+    ''' <summary>
+    ''' The stored CriteriaMethodId (OutputSubscription.DataFormatId): criteria entered with the subscription, or pre-saved report criteria.
+    ''' </summary>
+    Public Enum CriteriaMethodIndex
+        CustomCriteria = Constants.OutputSubscriptionDataFormatIndex.Generic
+        ReportCriteriaControl = Constants.OutputSubscriptionDataFormatIndex.PreSavedReportCriteria
+    End Enum
+
     Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
         Return New CriteriaMethod.FilterArguments()
     End Function

@@ -17,6 +17,14 @@ Partial Public Class DeliveryStatus
 	Private Const LIST_SQL_ORDER_BY As String = " ORDER BY DeliveryStatusCode"
 #End Region
 
+	''' <summary>
+	''' The stored DeliveryStatusId values (see Constants.DeliveryStatusIndex).
+	''' </summary>
+	Public Enum DeliveryStatusIndex
+		NotDelivered = Constants.DeliveryStatusIndex.NotDelivered
+		NextRun = Constants.DeliveryStatusIndex.NextRun
+	End Enum
+
 	Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
 		Return New DeliveryStatus.FilterArguments
 	End Function

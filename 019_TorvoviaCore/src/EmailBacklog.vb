@@ -23,6 +23,15 @@ Partial Public Class EmailBacklog
     Private Const LIST_SQL_ORDER_BY As String = " ORDER BY DateEmailed"
 #End Region
 
+    ''' <summary>
+    ''' The stored EmailBacklogStatus (labelled by the list query).
+    ''' </summary>
+    Public Enum Status
+        Pending = 1
+        Sent = 2
+        Failed = 3
+    End Enum
+
 #Region "FilterArguments Class"
     ''' <summary>
     ''' Implementation Class of <see cref="BaseFilterArguments">BaseFilterArguments</see>

@@ -25,6 +25,16 @@ Partial Public Class StatisticType
     Private Const LIST_SQL_ORDER_BY As String = " ORDER BY StatisticTypeName"
 #End Region
 
+    ''' <summary>
+    ''' The stored StatisticTypeId of a statistic (Statistic.StatisticType): how its panel shows the data.
+    ''' </summary>
+    Public Enum StatisticTypeIndex
+        Scalar = 1
+        Grid = 2
+        Chart = 3
+        Gauge = 4
+    End Enum
+
     Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
         Return New FilterArguments
     End Function

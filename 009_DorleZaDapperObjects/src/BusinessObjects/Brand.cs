@@ -7,7 +7,6 @@ using Dapper; using Dapper.Contrib;
 using Torvovia.Core;
 using Torvovia.Core.DapperEntityModels;
 using Torvovia.Interfaces;
-using Torvovia.Interfaces.Collections;
 using System.Linq;
 
 using DorleZa.Models.DataModels;
@@ -62,12 +61,12 @@ namespace DorleZa.DapperObjects.BusinessObjects
 
         public override IEnumerable<Object> FetchListForComboControl(IDapperFilterArguments fargs)
         {
-            return new Queries.Brand.FetchListForComboControlQuery(this.SysArgs, DbTrans).Execute(fargs);
+            return new Queries.Brand.FetchListForComboControlQuery(this.SysArgs, this.Dap.DbTrans).Execute(fargs);
         }
 
-        public override System.ComponentModel.IBindingList DoFetchListForListControl(IDapperFilterArguments args = null)
+        public override System.ComponentModel.IBindingList FetchListForListControl(IDapperFilterArguments args = null)
         {
-            return new Queries.Brand.FetchListQuery(this.SysArgs, DbTrans).Execute(args);
+            return new Queries.Brand.FetchListQuery(this.SysArgs, this.Dap.DbTrans).Execute(args);
         }
 
         public override List<string> GetListOfWritableFields()
@@ -79,6 +78,17 @@ namespace DorleZa.DapperObjects.BusinessObjects
                     "BrandDescription",
                     "DeletedDate"
                 }.Except(GetListOfReadOnlyFields()).ToList();
+        }
+
+        public override IDapperEntityModel PopulateModelFromQueryModel(IDapperQueryModel qm)
+        {
+            var model = new BrandModel();
+            SetDefaults(ref model);
+
+            model.BrandId = (int)qm.GetMappedFieldValue("BrandId").Value;
+            model.BrandCode = (string)qm.GetMappedFieldValue("BrandCode").Value;
+            model.BrandDescription = (string)qm.GetMappedFieldValue("BrandDescription").Value;
+            return model;
         }
 
         public override IMethodResult ReActivateChildren(object id, DateTime deletedDate)
@@ -123,7 +133,7 @@ namespace DorleZa.DapperObjects.BusinessObjects
         {
             if (fargs == null) fargs = CreateFilterArguments();
             fargs.Clear();
-            return DoFetchListWithProperties(fargs).ToList();
+            return FetchListWithProperties(fargs).Cast<BrandModel>().ToList();
         }
         protected override void ValidateRecordUsingDatabase(List<IValidateRecordResult> errors)
         {
@@ -161,9 +171,9 @@ namespace DorleZa.DapperObjects.BusinessObjects
             filterArgs.FilterParameters.Add(new FilterParameter(this.TableName, "BrandId", DbType.Int32, 0, ">"));
             string where = Data.CreateWhereFromArrayList(filterArgs);
 
-            using (DbCommand cmd = Data.CreateCommand(this.SysArgs, this.DbTrans, filterArgs, sql, where))
+            using (DbCommand cmd = Data.CreateCommand(this.SysArgs, this.Dap.DbTrans, filterArgs, sql, where))
             {
-                return Data.ExecuteDataTable(this.SysArgs, this.DbTrans, cmd);
+                return Data.ExecuteDataTable(this.SysArgs, this.Dap.DbTrans, cmd);
             }
         }
 

@@ -7,7 +7,6 @@ using Dapper; using Dapper.Contrib;
 using Torvovia.Core;
 using Torvovia.Core.DapperEntityModels;
 using Torvovia.Interfaces;
-using Torvovia.Interfaces.Collections;
 using System.Linq;
 
 using DorleZa.Models.DataModels;
@@ -46,9 +45,9 @@ namespace DorleZa.DapperObjects.BusinessObjects
             return new MethodResult(IMethodResult.MethodResultStatus.Ok);
         }
 
-        public override IBindingList DoFetchListForListControl(IDapperFilterArguments args = null)
+        public override IBindingList FetchListForListControl(IDapperFilterArguments args = null)
         {
-            return new FetchListQuery(this.SysArgs, DbTrans).Execute(args);
+            return new FetchListQuery(this.SysArgs, this.Dap.DbTrans).Execute(args);
         }
 
         /// <summary>
@@ -58,7 +57,7 @@ namespace DorleZa.DapperObjects.BusinessObjects
         /// <returns>List of matching records</returns>
         public override IEnumerable<Object> FetchListForComboControl(IDapperFilterArguments fargs)
         {
-            return new FetchListForComboControlQuery(this.SysArgs, DbTrans).Execute(fargs);
+            return new FetchListForComboControlQuery(this.SysArgs, this.Dap.DbTrans).Execute(fargs);
         }
 
         /// <summary>
@@ -147,7 +146,7 @@ namespace DorleZa.DapperObjects.BusinessObjects
             var fargs = this.CreateFilterArguments();
             fargs.Add("PackrunId", packrunId, "=");
             fargs.Add("DeletedDate", deletedDate, ">=");
-            return DoFetchListWithProperties(fieldNames, fargs);
+            return FetchListWithProperties(fieldNames, fargs).Cast<PackrunDowntimeModel>();
         }
         /// <summary>
         /// Returns the number of records that match the specified Packrun and deleted date.

@@ -1,6 +1,5 @@
 using Torvovia.Core;
 using Torvovia.Core.DapperEntityModels;
-using Torvovia.Core.Extensions;
 using Torvovia.Interfaces;
 using System;
 using System.Collections.Generic;

@@ -91,7 +91,7 @@ Namespace Translation
         Public Class EnumMessagesDataTable
             Inherits TypedTableBase(Of EnumMessagesRow)
             Public Sub New()
-                TypedDataSetSupport.AddColumns(Me, "EnumMessages", "EnumKey", GetType(String), "Description", GetType(String), "TranslatedText", GetType(String))
+                TypedDataSetSupport.AddColumns(Me, "EnumMessages", "EnumKey", GetType(String), "EnglishText", GetType(String), "TranslatedText", GetType(String))
                 PrimaryKey = {Columns("EnumKey")}
             End Sub
             Public ReadOnly Property EnumKeyColumn As DataColumn
@@ -104,8 +104,8 @@ Namespace Translation
                     Return Columns("TranslatedText")
                 End Get
             End Property
-            Public Function AddEnumMessagesRow(enumKey As String, description As String, translatedText As String) As EnumMessagesRow
-                Return CType(Rows.Add(enumKey, description, translatedText), EnumMessagesRow)
+            Public Function AddEnumMessagesRow(enumKey As String, englishText As String, translatedText As String) As EnumMessagesRow
+                Return CType(Rows.Add(enumKey, englishText, translatedText), EnumMessagesRow)
             End Function
             Protected Overrides Function NewRowFromBuilder(builder As DataRowBuilder) As DataRow
                 Return New EnumMessagesRow(builder)
@@ -234,9 +234,9 @@ Namespace Translation
                     Return TypedDataSetSupport.Nz(Me("EnumKey"))
                 End Get
             End Property
-            Public ReadOnly Property Description As String
+            Public ReadOnly Property EnglishText As String
                 Get
-                    Return TypedDataSetSupport.Nz(Me("Description"))
+                    Return TypedDataSetSupport.Nz(Me("EnglishText"))
                 End Get
             End Property
             Public Property TranslatedText As String

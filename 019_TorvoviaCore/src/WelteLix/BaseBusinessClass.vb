@@ -267,6 +267,38 @@ Namespace WelteLix
 #End Region
 
 #Region "Open"
+        Public Function ToWords() As String
+            Return ClassNameAsWords()
+        End Function
+        ''' <summary>
+        ''' Gives a new grid row the default values of a new record (the key excepted).
+        ''' </summary>
+        Public Overridable Sub InitDataRow(ByRef dataRow As DataRow)
+            Dim newRow As DataRow = mDataTable.NewRow
+            For Each col As DataColumn In mDataTable.Columns
+                Dim rowFieldName As String = GetDataRowMapFieldName(col.ColumnName)
+                If col.ColumnName <> PrimaryKeyFieldName AndAlso dataRow.Table.Columns.Contains(rowFieldName) AndAlso Not IsDBNull(newRow(col)) Then dataRow(rowFieldName) = newRow(col)
+            Next
+        End Sub
+        ''' <summary>
+        ''' Makes a grid row the record: an added row starts a new record, any other is opened by its key; then the
+        ''' row's values (the key excepted) are copied in, ready to be validated and saved.
+        ''' </summary>
+        Public Overridable Function OpenDataRow(ByVal dataRow As DataRow) As IMethodResult
+            If dataRow Is Nothing Then Return New MethodResult(New ArgumentNullException("dataRow"))
+            Dim keyFieldName As String = GetDataRowMapFieldName(PrimaryKeyFieldName)
+            If dataRow.RowState = DataRowState.Detached OrElse dataRow.RowState = DataRowState.Added Then
+                AddNew()
+            Else
+                Dim result As IMethodResult = OpenRecord(dataRow(keyFieldName))
+                If Not result.IsSuccessful Then Return result
+            End If
+            For Each col As DataColumn In mDataTable.Columns
+                Dim rowFieldName As String = GetDataRowMapFieldName(col.ColumnName)
+                If col.ColumnName <> PrimaryKeyFieldName AndAlso Not col.ReadOnly AndAlso dataRow.Table.Columns.Contains(rowFieldName) Then mDataRow(col) = dataRow(rowFieldName)
+            Next
+            Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+        End Function
         Public Overridable Function OpenRecord(ByVal value As Object) As IMethodResult Implements IRGDataObject.OpenRecord
             Using cmd As DbCommand = KeyCommand($"SELECT * FROM {TableName} WHERE [{PrimaryKeyFieldName}] = @Id", value)
                 Return OpenRecordByCommand(cmd)

@@ -64,6 +64,29 @@ namespace DorleZa.DapperObjects.Queries.Brand
             /// Gets or sets Brand Concur Time Stamp. 
             /// </summary>
             public byte[] ConcurTimeStamp { get; set; }
+
+            /// <summary>
+            /// Override of GetMappedFieldValue
+            /// </summary>
+            /// <param name="tableFieldName"></param>
+            /// <returns>DapperMappedFieldInfo</returns>
+            public override IDapperMappedFieldInfo GetMappedFieldValue(string tableFieldName)
+            {
+                switch (tableFieldName)
+                {
+                    case "BrandId":
+                        return new MappedFieldInfo("Id", Id);
+
+                    case "BrandCode":
+                        return new MappedFieldInfo("Code", Code);
+
+                    case "BrandDescription":
+                        return new MappedFieldInfo("Description", Description);
+
+                    default:
+                        return base.GetMappedFieldValue(tableFieldName);
+                }
+            }
         }
     }
 }

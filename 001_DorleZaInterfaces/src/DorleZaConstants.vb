@@ -1,0 +1,540 @@
+Imports System
+''' <summary>
+''' Ids and option values shared by the DorleZa parts. Where a business object's own index enum holds the same
+''' id (TransType, PackStatus, PalletStatus, OrderStatus, OrderUnitType, PaymentMethod, PaymentRunStatus, ReworkResult,
+''' InwardsReceiptType, PackrunCreationFrequency, ChargeMethod), the value is taken from it; ids that no code states
+''' are numbered after the known ones.
+''' </summary>
+Public Class DorleZaConstants
+
+#Region "ChargeMethodIndex"
+    Public Enum ChargeMethodIndex
+        OOTCalculation = 8
+    End Enum
+#End Region
+
+#Region "CreditType"
+    Public Enum CreditType
+        CustomerDamaged = 4
+        MarketReturn = 5
+    End Enum
+#End Region
+
+#Region "EmptyContainerTransactionTypeIndex"
+    Public Enum EmptyContainerTransactionTypeIndex
+        CreateNewBins = 1
+    End Enum
+#End Region
+
+#Region "InwardsReceiptTypeIndex"
+    Public Enum InwardsReceiptTypeIndex
+        Farm = 4
+        FromSite = 5
+        FromSupplier = 2
+        Preprinted = 6
+    End Enum
+#End Region
+
+#Region "LabelTypeFormatIndex"
+    Public Enum LabelTypeFormatIndex
+        BestBefore = 1
+        DRLMap = 2
+        DRLMapWithPackedDates = 3
+        JandBCount = 4
+        JandBWeight = 5
+        MrsFields = 6
+        MrsFieldsPackedDates = 7
+        NZGAP = 8
+        NZGAPWithoutCode = 9
+        Packed = 10
+        Simple = 11
+        Weck = 12
+        WeckOriginal = 13
+        WeckWithPackedDates = 14
+        WeckWithPackedDatesOriginal = 15
+    End Enum
+#End Region
+
+#Region "MarketUserDefined"
+    ''' <summary>
+    ''' PalletMarket.UserDefined: zero marks a market computed from the stock on the pallet.
+    ''' </summary>
+    Public Enum MarketUserDefined
+        Stock = 0
+    End Enum
+#End Region
+
+#Region "OrderStatusIndex"
+    Public Enum OrderStatusIndex
+        Archived = 2
+        Cancelled = 4
+    End Enum
+#End Region
+
+#Region "OrderTypeIndex"
+    Public Enum OrderTypeIndex
+        Pack_Prod_Transfer = 6
+        Pack_Sell = 7
+        Pallet_Return = 8
+        Pallet_Sell = 9
+        SupplierOrder = 10
+    End Enum
+#End Region
+
+#Region "OrderUnitTypeIndex"
+    Public Enum OrderUnitTypeIndex
+        CaseUnits = 5
+        Fruit = 6
+        KG = 1
+        Pack = 3
+        Packs = 7
+        Pallets = 8
+        units = 9
+        UnitsPerPallet = 10
+        Weight = 11
+        WeightUnits = 12
+    End Enum
+#End Region
+
+#Region "PackStatusIndex"
+    ''' <summary>
+    ''' Pack status ids (Pack.PackStatusId), valued as PackStatus.PackStatusIndex; the statuses it has no
+    ''' member for are numbered after it.
+    ''' </summary>
+    Public Enum PackStatusIndex
+        Allocated = 11
+        BulkPalletDespatched = 17
+        Deleted = 4
+        Despatched = 3
+        InStore = 2
+        IsDespatched = 3
+        Packed = 1
+        ReadyToTip = 18
+        Returned = 14
+        ReturnedToPackRun = 19
+        Tipped = 7
+        WriteOff = 6
+        WrittenOff = 6
+    End Enum
+#End Region
+
+#Region "PackrunCreationFrequencyIndex"
+    Public Enum PackrunCreationFrequencyIndex
+        Daily = 1
+    End Enum
+#End Region
+
+#Region "PalletStatusIndex"
+    ''' <summary>
+    ''' Pallet status ids (Pallet.PalletStatusId), valued as PalletStatus.PalletStatusIndex; the statuses it has no
+    ''' member for are numbered after it.
+    ''' </summary>
+    Public Enum PalletStatusIndex
+        Allocated = 8
+        InStore = 1
+        Onhold = 16
+        Packed = 7
+        PartDispatch = 17
+        Provisional = 18
+        ReadyToTip = 19
+        Unlabelled = 20
+        XFacilityDespatchError = 21
+    End Enum
+#End Region
+
+#Region "PaymentMethodIndex"
+    Public Enum PaymentMethodIndex
+        KG = 2
+        Unit = 3
+    End Enum
+#End Region
+
+#Region "PaymentRunStatusIndex"
+    Public Enum PaymentRunStatusIndex
+        Current = 1
+        Future = 4
+        Processed = 3
+        Unprocessed = 6
+    End Enum
+#End Region
+
+#Region "ReworkResultIndex"
+    Public Enum ReworkResultIndex
+        Downgrade = 2
+        NotProcessed = -1
+        Reinstate = 4
+    End Enum
+#End Region
+
+#Region "SupplierDeductionsSummaryGroupByCriteriaIndex"
+    ''' <summary>
+    ''' Grouping of the supplier deductions summary; the report names the same values with the "fp" prefix.
+    ''' Anything else groups by payment run.
+    ''' </summary>
+    Public Enum SupplierDeductionsSummaryGroupByCriteriaIndex
+        fpSupplierDeductionsSummaryGroupByPaymentRun = 0
+        Deduction = 1
+        ChargeMethod = 2
+        Supplier = 3
+        SupplierModule = 4
+        fpSupplierDeductionsSummaryGroupByDeductionType = Deduction
+        fpSupplierDeductionsSummaryGroupByChargeMethod = ChargeMethod
+        fpSupplierDeductionsSummaryGroupBySupplier = Supplier
+        fpSupplierDeductionsSummaryGroupBySupplierModule = SupplierModule
+    End Enum
+#End Region
+
+#Region "TransTypeIndex"
+    ''' <summary>
+    ''' Transaction types, stored as TransHeader.TransTypeId. Members named as in TransType.TransTypeIndex keep its
+    ''' values and a "TTnn_" member is nn; for the other members no code states the stored id, so they are numbered
+    ''' from 100 and members spelt alike (Dispatch/Despatch, with or without "_") share one value.
+    ''' </summary>
+    Public Enum TransTypeIndex
+        ActivatePack = 100
+        Add_Pack = 101
+        AddToReworkRun = 102
+        AdjustmentPackagingRunPackagingMaterial = 103
+        AdjustmentSalesMaterial = 104
+        AdjustPack = 105
+        AllocatePackToIssue = 106
+        AllocatePallet = 107
+        ALLOCATEPALLET_PACKRUN_BULK = 108
+        ALLOCATEPALLET_PACKRUN_TRAYED = 109
+        AllocateStockToIssue = 110
+        AllowMixedMaterial = 36
+        ALLTIP = 111
+        AmendPackaging = 112
+        AmendPallet = 113
+        AmendPalletLineWeight = 114
+        AmendPalletNETWeight = 115
+        AmendPalletWeight = 116
+        BinDeletion = 2
+        BinReceipt = 3
+        BinReturn = 117
+        BinTip = 118
+        BinTipped = 4
+        BinTipReversal = 119
+        BulkInsertTransactionRecords = 120
+        BulkPackReturnProduct = 121
+        BulkPalletDespatch = 122
+        ChangeBinDetails = 123
+        ChangeInternalPicker = 124
+        ChangePalletOwner = 125
+        ChangePalletType = 126
+        CombinedReceipt = 127
+        CombinedTip = 128
+        CombinedTipReversal = 129
+        CompleteDespatchPack = 130
+        CompleteDespatchPallet = 131
+        CompletePackBulk = 132
+        CompletePallet = 133
+        CompleteReceiptBulk = 134
+        CreateCustomerDespatch = 135
+        CreateEmptyBin = 136
+        CreateIntercoDespatch = 137
+        CreateInventory = 138
+        CreateOrAmendPalletTemperature = 139
+        CreatePackaging = 140
+        CreatePacks = 141
+        CreatePallet = 142
+        CreditDeletePallet = 143
+        CreditDespatch = 144
+        CreditMarket = 145
+        CreditNote = 146
+        CreditNoteDeletion = 39
+        CreditNotePalletCreation = 147
+        CreditPalletRework = 148
+        CreditUnDespatch = 149
+        DeAllocatePackToIssue = 150
+        DeAllocateStockToIssue = 151
+        Debit = 152
+        DebitedReturnTransfer = 153
+        DebitMarket = 154
+        DebitNoteCreation = 155
+        DebitNotePalletCreation = 156
+        DebitPallets = 157
+        DeductForInwardsReceiptPallets = 158
+        DeleteBin = 159
+        DeleteBulkInsertTransactionRecords = 160
+        DeleteDespatch = 161
+        DeletePack = 162
+        DeletePackaging = 163
+        DeletePallet = 164
+        DeleteReceipt = 165
+        DematPalletLoadCreation = 166
+        DematPalletLoadDeletion = 167
+        DESPALL = 168
+        Despatch = 169
+        DespatchAdvice = 170
+        DespatchAllocate = 171
+        DespatchAllocatePartPack = 172
+        DespatchAllocatePartPallet = 173
+        DespatchDeallocate = 174
+        DespatchDeletion = 175
+        DespatchDirectDespatch = 176
+        DespatchLine = 177
+        DespatchPackaging = 178
+        DespatchPackToCustomer = 179
+        DespatchPackToDamaged = 180
+        DespatchPallet = 181
+        DESPATCHPALLETCASUAL = 182
+        DESPATCHPALLETTRAY = 183
+        DespatchReinstate = 184
+        DespatchRollUpPallet = 185
+        DespatchUnAllocatePartPallet = 186
+        DespatchUnPallet = 187
+        DismantlePalletPartReturn = 188
+        DispatchOrder = 189
+        ExportLabelMissing = 190
+        ExportLabelPrinted = 191
+        FieldPackQualityUpdate = 67
+        FinalisedTransfer = 192
+        HandlingUnitAddedRemovedFromPallet = 193
+        HandlingUnitPalletised = 194
+        HandlingUnitRemovedFromPallet = 195
+        HandlingUnitReworkedStore = 196
+        HandlingUnitStoreReworked = 197
+        IncreaseHandlingUnitSummary = 198
+        InventoryAdjustment = 199
+        InventoryCreation = 200
+        InventoryTransfer = 201
+        InwardsLoad = 202
+        InwardsPalletCreation = 203
+        InwardsReceiptComplete = 204
+        IssuePack = 205
+        IssuePallet = 206
+        LinePickTransfer = 207
+        LoadTruck = 208
+        Locate = 209
+        LocatePallet = 37
+        ManuallyReceiptPalletsAtReceiptOrHub = 210
+        MarketAdjustment = 211
+        MarketAdjustmentDeletion = 212
+        MixPallet = 213
+        MoveDespatch = 214
+        MovedPallet = 215
+        MovePacks = 216
+        MovePacksOnScreen = 217
+        MovePackToPallet = 218
+        MoveStock = 219
+        MoveVariations = 220
+        NewBin = 221
+        NewCreditNote = 222
+        NewDebitNote = 223
+        NewPack = 224
+        NewPackaging = 225
+        NewPallet = 226
+        NewReceipt = 227
+        NewSupplyPack = 228
+        NewSupplyPackaging = 229
+        NotSpecified = 230
+        OutstoreSold = 231
+        OutstoreUnallocateDespatch = 232
+        PackaAdjust = 233
+        PackaAdjustPlanting = 234
+        PackAdd = 235
+        PackAddedRemovedFromPallet = 236
+        PackagingDespatch = 237
+        PackagingGoodsInward = 238
+        PackagingMaterialConsumption = 239
+        PackagingMaterialReceipt = 240
+        PackagingPackrunUsage = 241
+        PackagingSeedBatch = 242
+        PackAllocate = 243
+        PackChangePack = 244
+        PackCreation = 15
+        PackCreditCreation = 245
+        PackCreditDeletion = 246
+        PackDeallocate = 247
+        PackDelete = 27
+        PackDeletion = 248
+        PackDepalletise = 249
+        PackDespatch = 21
+        PackDespatchCreation = 250
+        PackDespatchDeletion = 251
+        PackDowngrade = 252
+        PackIntoInventory = 253
+        PackModify = 254
+        PackPack = 255
+        PackPackProductIssue = 256
+        PackPalletise = 18
+        PackPalletised = 257
+        PackPickRateUpdate = 68
+        PackProductIssue = 258
+        PackReceipt = 259
+        PackReceiptUpdate = 260
+        PackRegrade = 261
+        PackReinstate = 262
+        PackRelabel = 263
+        PackRemovedFromPallet = 264
+        PackReturn = 32
+        PackReturnToHost = 265
+        PackRework = 28
+        PackReworkedOnPallet = 266
+        PackReworkedStore = 267
+        PackrunAllocate = 268
+        PackRunClosed = 269
+        PackrunDeallocate = 270
+        PackRunOffLine = 271
+        PackRunTip = 272
+        PacksMovedBySingleScanning = 273
+        PackStatusChange = 274
+        PackToPallet = 275
+        PackTransfer = 276
+        PackUngrade = 277
+        PackUnProcess = 278
+        PackWeight = 279
+        PackWriteOff = 26
+        PaletteUndo = 280
+        PalletAllocate = 281
+        PalletAllocated = 282
+        PalletCreation = 17
+        PalletDeallocated = 283
+        PalletDeletion = 284
+        PalletDematLoad = 285
+        PalletDespatch = 29
+        PalletDespatchCreation = 286
+        PalletDespatchDeletion = 287
+        PalletDespatchPallet = 288
+        PalletDespatchReinstate = 289
+        PalletDespatchTemperature = 290
+        PalletDespatchTreatment = 291
+        PalletDespatchWeightAdjustment = 292
+        PalletDispatch = 29
+        PalletisationCharge = 293
+        PalletisationUncharge = 294
+        PalletisationVarianceCharge = 295
+        PalletisePack = 296
+        PalletLocation = 297
+        PalletOnarrivalTreatment = 298
+        PalletPackrunAllocation = 79
+        PalletPackrunReverse = 299
+        PalletPackweightAdjustment = 300
+        PalletQualityInspection = 301
+        PalletQualityInspectionDeletion = 302
+        PalletReceipt = 303
+        PalletReturnToHost = 304
+        PalletReworkPallet = 305
+        PalletReworkTreatment = 306
+        PalletTemperatureChange = 307
+        PalletTipped = 308
+        PalletTreatment = 309
+        PalletTreatmentDelete = 310
+        PalletTreatmentEnd = 311
+        PalletTypeRework = 58
+        PalletUnPalletise = 312
+        PalletWeight = 313
+        PalletWriteOff = 43
+        PartialPalletReturn = 314
+        PartialReturn = 315
+        PayrollExportPack = 316
+        PayrollId_export = 317
+        PickRate = 318
+        PoolHandlingUnitStoreReworked = 319
+        PoolPackReworkedOnPallet = 320
+        PoolPackReworkedStore = 321
+        PrintJob = 322
+        ProcessingLineScaleProduction = 323
+        ProcessingLineSerialProduction = 324
+        ProcessPackaging = 325
+        ProcessReworks = 326
+        ProduceDespatch = 327
+        ProduceDespatchCancel = 328
+        ProductReceipt = 329
+        ptPackagingMaterialReceipt = 330
+        Re_Activate_Pack = 331
+        ReAssignPack = 332
+        Receipt = 333
+        ReceiptAmendment = 11
+        ReceiptBin = 334
+        ReceiptPackaging = 335
+        ReceiptSupplyPackaging = 336
+        ReceiveInwardsRecieptTransaction = 337
+        ReceivePalletsToFacility = 338
+        ReinstatePack = 339
+        ReinstatePacksOnScreen = 340
+        ReinstatePalletLine = 341
+        ReinstatePalletsOnScreen = 342
+        RemoveCreditPacks = 343
+        RemoveDebitPacks = 344
+        RemoveFromReworkRun = 345
+        RemoveIndicatorFromPallet = 346
+        RemovePalletFromTruck = 347
+        RemovePalletTemperatureValue = 348
+        Repack_Pallet = 349
+        RepackHandlingUnitStore = 350
+        Retip_Pack = 20
+        RetipPack = 20
+        ReturnInwardsPack = 351
+        ReturnInwardsPackTransaction = 352
+        ReturnInwardsPallet = 353
+        ReturnInwardsPalletTransaction = 354
+        ReturnPack = 355
+        ReturnPackReversal = 356
+        ReturnPallets = 357
+        ReturnSupplyPack = 358
+        ReturnSupplyPackaging = 359
+        ReworkPack = 40
+        ReworkResult = 360
+        RollupPallet = 361
+        SalesOrderAllocateUpliftPallets = 362
+        ScanPackstocktake = 363
+        ScanPalletOntoTruck = 364
+        ScanPreweighPack = 365
+        ScanPreweighPallet = 366
+        SeedBatchPutOut = 367
+        SellSold = 368
+        SetIndicatorOnPallet = 369
+        SetPalletToError = 370
+        SetPalletToField = 371
+        ShipUnits = 372
+        SortPack = 373
+        SplitPack = 374
+        SplitPackReverse = 375
+        StockTakeAdjustmentPackaging = 376
+        StockToDispatch = 377
+        SupplyGrainger = 378
+        Tip_Pallet = 379
+        TipBin = 380
+        Tipping = 381
+        TipWholeBin = 382
+        Transfer = 383
+        TransferToNewPallet = 384
+        TransferToPack = 385
+        TrolleyDespatch = 386
+        TrolleyDespatchReversal = 387
+        TruckLoadCreation = 388
+        TruckLoadDeletion = 389
+        TT17_CreateBin = 17
+        TT28_DespatchPallet = 28
+        TT32_UndespatchPallet = 32
+        TT49_CreateReworkBin = 49
+        UnAllocatePallet = 390
+        UnallocatePartPallet = 391
+        UnallocateStock = 392
+        UndespatchPallet = 393
+        UndespatchPartPallet = 394
+        UndespatchRollUpPallet = 395
+        UnLoadTruck = 396
+        Unpack = 397
+        UnpackReversal = 398
+        UnPalletisePack = 399
+        UnreceiptBin = 13
+        UntipPack = 34
+        UntipPallet = 400
+        UpdatePackWeight = 401
+        UpdatePicker = 64
+        UpgradePack = 402
+        UpliftFromDespatch = 403
+        UseScrapPacks = 404
+        WeightAdjustment = 405
+        Write_Off_Pack = 406
+        Write_Off_Unpalletise = 407
+        WriteOffMixedPackaging = 408
+        WriteOffPack = 406
+        WriteOffPackaging = 409
+    End Enum
+#End Region
+
+End Class

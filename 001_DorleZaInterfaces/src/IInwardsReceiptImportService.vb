@@ -1,0 +1,5 @@
+Public Interface IInwardsReceiptImportService
+
+    Sub ImportReceipts()
+
+End Interface

@@ -2,9 +2,10 @@ Imports Torvovia.Interfaces
 
 ''' <summary>
 ''' A business object that the bulk transaction manager inserts, updates and broadcasts in sets.
+''' GetPropertyValue comes from IWelteLix, which every business object implements.
 ''' </summary>
 Public Interface IBulkTransactionClass
-    Inherits IDataObject
+    Inherits IDataObject, IWelteLix
 
     ReadOnly Property BroadcastClass As Boolean
     ReadOnly Property LookupField As String
@@ -12,8 +13,6 @@ Public Interface IBulkTransactionClass
     Function LookupFields() As Dictionary(Of String, DbType)
 
     Function GetDataTableForBulkInsert() As DataTable
-
-    Function GetPropertyValue(propertyName As String, defaultValue As Object) As Object
 
     Function BulkUpdate(updateParameters As Dictionary(Of String, Object), args As IFilterArguments) As IMethodResult
 

@@ -6,7 +6,6 @@ Imports DorleZa.Interfaces.Structures
 ''' </summary>
 Public Interface ICharacteristicParent
 
-    Property ParentId As Integer
     ReadOnly Property IdFieldName As String
 
     Function GetCharacteristics(value As Integer, deleted As Date) As IEnumerable(Of ICharacteristicValue)

@@ -4,6 +4,8 @@ Public Interface IOrderPalletValidator
     ReadOnly Property SysArgs As ISystemArguments
     Property OrderId As Integer
     Property DespatchId As Integer
+    ReadOnly Property ValidIds As IEnumerable(Of Integer)
+    ReadOnly Property ValidCustomerProductIds As IEnumerable(Of Integer)
 
     ''' <summary>
     ''' The options also carry OrderId and DespatchId, which this interface exposes separately.

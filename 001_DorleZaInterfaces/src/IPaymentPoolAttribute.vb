@@ -1,15 +1,10 @@
 Imports Torvovia.Interfaces
 Public Interface IPaymentPoolAttribute
 
-    Property PaymentPoolId As Integer
-
     ''' <summary>
-    ''' Names the field behind AttributeId, which is untyped Object, as are the GetAttributeIds
-    ''' results.
+    ''' Names the field behind the attribute ids, which GetAttributeIds returns untyped (Object).
     ''' </summary>
     ReadOnly Property AttributeIdFieldName As String
-
-    Property AttributeId As Object
 
     Function EnforceDeleteRecordsByPaymentPoolId(poolId As Integer) As IMethodResult
 

@@ -166,6 +166,14 @@ Public Class Constants
     End Select
   End Function
 
+  ''' <summary>
+  ''' What UI control data is built for, passed as GetUIControlData's gap between controls: grid columns for
+  ''' printing are not laid out, so they take no gap.
+  ''' </summary>
+  Enum CtrlType
+    PrintGridCols = 0
+  End Enum
+
 #End Region
 
 #Region "Scheduling and delivery (stored)"

@@ -16,9 +16,18 @@ Public Class RadPropertyKey
     Me.ControlName = controlName
   End Sub
 
+  ''' <summary>
+  ''' A property that holds one bound (From or To) of a range filter on the field.
+  ''' </summary>
+  Public Sub New(ByVal tableName As String, ByVal fieldName As String, ByVal isRangeBound As Boolean)
+    Me.New(tableName, fieldName)
+    Me.IsRangeBound = isRangeBound
+  End Sub
+
   Public ReadOnly Property TableName As String
   Public ReadOnly Property FieldName As String
   Public ReadOnly Property ControlName As String
+  Public ReadOnly Property IsRangeBound As Boolean
 
 End Class
 

@@ -50,8 +50,8 @@ Public Class OriginalPalletDataHelper
                     With dt.Current
 
                         Dim originalPalletJson = New OriginalPalletJson() With {
-                            .PalletNumber = CStr(.Item("OriginalPallet")),
-                            .Quantity = CDec(.Item("Quantity"))
+                            .PalletNumber = CStr(dt.Current("OriginalPallet")),
+                            .Quantity = CDec(dt.Current("Quantity"))
                         }
 
                         originalPalletJsons.Add(originalPalletJson)

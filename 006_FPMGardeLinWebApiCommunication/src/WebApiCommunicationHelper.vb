@@ -8,7 +8,8 @@ Imports DorleZa.BusinessObjects
 Imports Newtonsoft.Json
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
+Imports ErrorResponseJson = DorleZa.MYOBApiCommunication.ErrorResponseJson
 
 ''' <summary>
 ''' Connects to the sales web service. It builds one route per ApiOperations member, signs in

@@ -519,9 +519,9 @@ Public Class AccountingBranch
                         Me.Broadcast(auditAction, Me.ID)
                     End If
 
-                    localMethResult.Result = MethodResult.MethodResultStatus.Successful
+                    localMethResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
-                    localMethResult.Result = MethodResult.MethodResultStatus.Failed
+                    localMethResult.Result = IMethodResult.MethodResultStatus.Failed
                 End If
                 Return localMethResult
 
@@ -613,9 +613,9 @@ Public Class AccountingBranch
             Case ISystemArguments.ClientTypeIndex.Standalone, ISystemArguments.ClientTypeIndex.NetClient
                 Dim localMethResult As New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, localMethResult.ErrorMessage) Then
-                    localMethResult.Result = MethodResult.MethodResultStatus.Successful
+                    localMethResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
-                    localMethResult.Result = MethodResult.MethodResultStatus.Failed
+                    localMethResult.Result = IMethodResult.MethodResultStatus.Failed
                 End If
                 Return localMethResult
 
@@ -644,7 +644,7 @@ Public Class AccountingBranch
 
                             ' the link does not exist so insert and do not broadcast events
                             Dim localMethResult As IMethodResult = Me.SaveRecord(False)
-                            If localMethResult.Result <> MethodResult.MethodResultStatus.Successful Then
+                            If localMethResult.Result <> IMethodResult.MethodResultStatus.Successful Then
                                 Return localMethResult
                                 ' an error has occured so exit the routine
 
@@ -663,7 +663,7 @@ Public Class AccountingBranch
                         If Me.RecordExists(accountsFilterArgs) Then
                             Me.EnforceDelete = True
                             Dim localMethResult As IMethodResult = Me.DeleteRecordsByFilterArguments(accountsFilterArgs, False, True)
-                            If localMethResult.Result <> MethodResult.MethodResultStatus.Successful Then
+                            If localMethResult.Result <> IMethodResult.MethodResultStatus.Successful Then
                                 Return localMethResult
                                 ' an error has occured so exit the routine
                             End If
@@ -877,9 +877,9 @@ Public Class AccountingBranch
                             Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
                         End If
 
-                        localMethResult.Result = MethodResult.MethodResultStatus.Successful
+                        localMethResult.Result = IMethodResult.MethodResultStatus.Successful
                     Else
-                        localMethResult.Result = MethodResult.MethodResultStatus.Failed
+                        localMethResult.Result = IMethodResult.MethodResultStatus.Failed
                     End If
 
                     Return localMethResult
@@ -969,9 +969,9 @@ Public Class AccountingBranch
 
             Case ISystemArguments.ClientTypeIndex.Standalone, ISystemArguments.ClientTypeIndex.NetClient
                 If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, methResult.ErrorMessage, methResult.WarningMessage, ignoreWarnings) Then
-                    methResult.Result = MethodResult.MethodResultStatus.Successful
+                    methResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
-                    methResult.Result = MethodResult.MethodResultStatus.ValidationFailed
+                    methResult.Result = IMethodResult.MethodResultStatus.ValidationFailed
                 End If
                 Return methResult
 

@@ -3,7 +3,7 @@ Option Strict On
 
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.ISystemArguments
+Imports ClientTypeIndex = Torvovia.Interfaces.ISystemArguments.ClientTypeIndex
 Imports System.ComponentModel
 Imports System.Runtime.Serialization
 Imports System.Text

@@ -326,7 +326,7 @@ Imports System.ComponentModel.DataAnnotations
         ' CInt(Nothing) is 0, so Nothing is rejected here too. DBNull or non-numeric values
         ' throw from CInt.
         If CInt(value) = 0 Then
-            Return New MethodResult(MethodResult.MethodResultStatus.Fatal, "Unable to open record where Id has not been specified.")
+            Return New MethodResult(IMethodResult.MethodResultStatus.Fatal, "Unable to open record where Id has not been specified.")
         End If
         ' The definitive primary key Id for all tables should be "Id"
         Dim filterArgs As New AdjustmentReason.FilterArguments()
@@ -403,9 +403,9 @@ Imports System.ComponentModel.DataAnnotations
                 Dim providerResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveRecordData(Me, providerResult.ErrorMessage) Then
                     If broadCastEvents Then Me.Broadcast(mevent, ID)
-                    providerResult.Result = MethodResult.MethodResultStatus.Complete
+                    providerResult.Result = IMethodResult.MethodResultStatus.Complete
                 Else
-                    providerResult.Result = MethodResult.MethodResultStatus.NoDataProviderSet
+                    providerResult.Result = IMethodResult.MethodResultStatus.NoDataProviderSet
                 End If
                 Return providerResult
         End Select
@@ -422,7 +422,7 @@ Imports System.ComponentModel.DataAnnotations
         Else
             ' Unchanged records return Complete without sending a command.
             If Not HasChanges Then
-                Return New MethodResult(MethodResult.MethodResultStatus.Complete)
+                Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
             End If
             Try
                 Dim myCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
@@ -431,7 +431,7 @@ Imports System.ComponentModel.DataAnnotations
                 ' unsaved values, id and old timestamp.
                 If ExecuteNonQuery(mSysArgs, mDbTransaction, myCommand) = 0 Then
                     ReOpenRequired = True
-                    Return New MethodResult(MethodResult.MethodResultStatus.Modified)
+                    Return New MethodResult(IMethodResult.MethodResultStatus.Modified)
                 Else
                     If mbIsNew Then
                         ' Only an insert needs the id read back. On update, ReturnId merely
@@ -453,7 +453,7 @@ Imports System.ComponentModel.DataAnnotations
                     ' key just saved.
                     OldId = ID
                     mbIsNew = False
-                    mResult.Result = MethodResult.MethodResultStatus.Complete
+                    mResult.Result = IMethodResult.MethodResultStatus.Complete
                 End If
             Catch ex As Exception
                 ' On an exception mbIsNew and OldId are left unchanged, so a retry repeats the
@@ -482,9 +482,9 @@ Imports System.ComponentModel.DataAnnotations
             Case ISystemArguments.ClientTypeIndex.REMOTEDATASERVICE, ISystemArguments.ClientTypeIndex.WINDOWS_DALVAVANPROVIDER
                 Dim providerResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, providerResult.ErrorMessage) Then
-                    providerResult.Result = MethodResult.MethodResultStatus.Complete
+                    providerResult.Result = IMethodResult.MethodResultStatus.Complete
                 Else
-                    providerResult.Result = MethodResult.MethodResultStatus.NoDataProviderSet
+                    providerResult.Result = IMethodResult.MethodResultStatus.NoDataProviderSet
                 End If
                 Return providerResult
         End Select
@@ -501,7 +501,7 @@ Imports System.ComponentModel.DataAnnotations
             If Not RecordExists(mvarFilterArgs) Then
                 AddNew()
                 Dim mResult As IMethodResult = SaveRecord(False)
-                If mResult.Result <> MethodResult.MethodResultStatus.Complete Then
+                If mResult.Result <> IMethodResult.MethodResultStatus.Complete Then
                     Return mResult
                 End If
             End If
@@ -516,13 +516,13 @@ Imports System.ComponentModel.DataAnnotations
             If RecordExists(mvarFilterArgs) Then
                 EnforceDelete = True
                 Dim mResult As IMethodResult = DeleteRecordsByFilterArguments(mvarFilterArgs, False, True)
-                If mResult.Result <> MethodResult.MethodResultStatus.Complete Then
+                If mResult.Result <> IMethodResult.MethodResultStatus.Complete Then
                     Return mResult
                 End If
             End If
         Next
 
-        Return New MethodResult(MethodResult.MethodResultStatus.Complete)
+        Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
     End Function
 
     Public Overrides ReadOnly Property HasChanges As Boolean
@@ -662,7 +662,7 @@ Imports System.ComponentModel.DataAnnotations
     Public Overrides Function DeleteRecord(value As Object, broadCastEvents As Boolean, ignoreWarnings As Boolean) As IMethodResult
 
         If value.Equals(0) Then
-            Return New MethodResult(MethodResult.MethodResultStatus.Fatal, "Unable to delete " & ClassNameAsWords & " record where AdjustmentReasonId has not been specified.")
+            Return New MethodResult(IMethodResult.MethodResultStatus.Fatal, "Unable to delete " & ClassNameAsWords & " record where AdjustmentReasonId has not been specified.")
         End If
 
         Select Case mSysArgs.ClientType
@@ -672,9 +672,9 @@ Imports System.ComponentModel.DataAnnotations
                 ' as the local path.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
                     If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.DELETE, ID)
-                    providerResult.Result = MethodResult.MethodResultStatus.Complete
+                    providerResult.Result = IMethodResult.MethodResultStatus.Complete
                 Else
-                    providerResult.Result = MethodResult.MethodResultStatus.NoDataProviderSet
+                    providerResult.Result = IMethodResult.MethodResultStatus.NoDataProviderSet
                 End If
                 Return providerResult
         End Select
@@ -689,20 +689,20 @@ Imports System.ComponentModel.DataAnnotations
             ' server date is always fetched. This test runs before the open result is checked.
             If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 'The Record is already deleted and delete is not enforced
-                Return New MethodResult(MethodResult.MethodResultStatus.Complete)
-            ElseIf deleteResult.Result <> MethodResult.MethodResultStatus.Complete Then
+                Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
+            ElseIf deleteResult.Result <> IMethodResult.MethodResultStatus.Complete Then
                 Return deleteResult
             End If
 
             '2. Check DeleteOK
             deleteResult = DeleteRecordOK(value, True)
-            If deleteResult.Result <> MethodResult.MethodResultStatus.Complete Then
+            If deleteResult.Result <> IMethodResult.MethodResultStatus.Complete Then
                 Return deleteResult
             End If
 
             ' 3. Delete Children
             deleteResult = DeleteChildren(CInt(value), broadCastEvents, ignoreWarnings)
-            If deleteResult.Result <> MethodResult.MethodResultStatus.Complete Then
+            If deleteResult.Result <> IMethodResult.MethodResultStatus.Complete Then
                 Return deleteResult
             End If
 
@@ -732,7 +732,7 @@ Imports System.ComponentModel.DataAnnotations
                 Return New MethodResult("Error Deleting 'Adjustment Reason' Record: " & ex.Message, ex)
             End If
         End Try
-        Return New MethodResult(MethodResult.MethodResultStatus.Complete)
+        Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
     End Function
 
     ''' <summary>
@@ -740,14 +740,14 @@ Imports System.ComponentModel.DataAnnotations
     ''' Complete. Only the remote provider can return Fatal or warnings.
     ''' </summary>
     Public Overrides Function DeleteRecordOK(value As Object, ignoreWarnings As Boolean) As IMethodResult
-        Dim mResult As New MethodResult(MethodResult.MethodResultStatus.Fatal)
+        Dim mResult As New MethodResult(IMethodResult.MethodResultStatus.Fatal)
 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.REMOTEDATASERVICE, ISystemArguments.ClientTypeIndex.WINDOWS_DALVAVANPROVIDER
                 If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, mResult.ErrorMessage, mResult.WarningMessage, ignoreWarnings) Then
-                    mResult.Result = MethodResult.MethodResultStatus.Complete
+                    mResult.Result = IMethodResult.MethodResultStatus.Complete
                 Else
-                    mResult.Result = MethodResult.MethodResultStatus.Fatal
+                    mResult.Result = IMethodResult.MethodResultStatus.Fatal
                 End If
                 Return mResult
         End Select
@@ -759,11 +759,11 @@ Imports System.ComponentModel.DataAnnotations
 
         ' Propagate Warning messages if Ignore warnings is false
         If ignoreWarnings Then
-            Return New MethodResult(MethodResult.MethodResultStatus.Complete)
+            Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
         ElseIf Len(mResult.WarningMessage) > 0 Then
             Return mResult
         Else
-            mResult.Result = MethodResult.MethodResultStatus.Complete
+            mResult.Result = IMethodResult.MethodResultStatus.Complete
         End If
         Return mResult
     End Function
@@ -795,7 +795,7 @@ Imports System.ComponentModel.DataAnnotations
 
         ' This table has no child records, so the result is always Complete.
         Try
-            Return New MethodResult(MethodResult.MethodResultStatus.Complete)
+            Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
         Catch ex As Exception
             Return New MethodResult("Error deleting child records for Adjustment Reason", ex)
         End Try
@@ -817,7 +817,7 @@ Imports System.ComponentModel.DataAnnotations
         If "DeletedDate".Length <> 0 Then
             Dim reason As AdjustmentReason = New AdjustmentReason(mSysArgs, mDbTransaction)
             Dim reActivateResult As IMethodResult = reason.OpenRecord(value)
-            If reActivateResult.Result <> MethodResult.MethodResultStatus.Complete Then Throw New ApplicationException(reActivateResult.ErrorMessage)
+            If reActivateResult.Result <> IMethodResult.MethodResultStatus.Complete Then Throw New ApplicationException(reActivateResult.ErrorMessage)
             ' The child cutoff is one minute before the recorded deletion. Example: a
             ' DeletedDate of 14:30 is passed on as 14:29.
             Dim originalDeletedDate As Date = reason.DeletedDate.AddMinutes(-1)
@@ -825,7 +825,7 @@ Imports System.ComponentModel.DataAnnotations
             ' again, so reactivation throws if another record with the same code is found.
             reason.DeletedDate = EmptyDateValue
             reActivateResult = reason.SaveRecord
-            If reActivateResult.Result <> MethodResult.MethodResultStatus.Complete Then Throw New ApplicationException(reActivateResult.ErrorMessage)
+            If reActivateResult.Result <> IMethodResult.MethodResultStatus.Complete Then Throw New ApplicationException(reActivateResult.ErrorMessage)
             ReActivateChildRecords(value, originalDeletedDate)
         End If
     End Sub

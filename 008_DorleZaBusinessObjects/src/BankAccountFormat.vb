@@ -7,7 +7,7 @@ Imports System.Runtime.Serialization
 Imports System.ComponentModel.DataAnnotations
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IObjectEvents
+Imports zalbeRexAction = Torvovia.Interfaces.IObjectEvents.zalbeRexAction
 
 #End Region 'Imports statements 
 
@@ -589,10 +589,10 @@ Public Class BankAccountFormat
 					REM ' If in the data class all we need is a AcceptChanges if not done in the client side
 					If broadCastEvents Then Broadcast(soloAction, ID)
 					REM ' --------------------
-					errmsg.Result = MethodResult.MethodResultStatus.Complete
+					errmsg.Result = IMethodResult.MethodResultStatus.Complete
 					REM ' --------------------
 				Else
-					errmsg.Result = MethodResult.MethodResultStatus.ErrorNotUpdated
+					errmsg.Result = IMethodResult.MethodResultStatus.ErrorNotUpdated
 					REM ' --------------------
 				End If
 				Return errmsg
@@ -647,7 +647,7 @@ Public Class BankAccountFormat
 						OldId = ID
 						mbIsNew = False
 						REM ' --------------------
-						errmsg.Result = MethodResult.MethodResultStatus.Complete
+						errmsg.Result = IMethodResult.MethodResultStatus.Complete
 						REM ' --------------------
 					End If
 				Catch ex As Exception
@@ -668,9 +668,9 @@ Public Class BankAccountFormat
                Case ISystemArguments.ClientTypeIndex.Client, ISystemArguments.ClientTypeIndex.WebClient
                    Dim errmsg As New MethodResult
                    If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, errmsg.ErrorMessage) Then
-                       errmsg.Result = MethodResult.MethodResultStatus.Complete
+                       errmsg.Result = IMethodResult.MethodResultStatus.Complete
                    Else
-                       errmsg.Result = MethodResult.MethodResultStatus.ErrorNotUpdated
+                       errmsg.Result = IMethodResult.MethodResultStatus.ErrorNotUpdated
                    End If
                    Return errmsg
                Case Else
@@ -690,7 +690,7 @@ Public Class BankAccountFormat
 							Dim result As IMethodResult = SaveRecord(False)
 							' The first failed save ends the loop. Rows already added before
 							' it are not undone here.
-							If result.Result <> MethodResult.MethodResultStatus.Complete Then
+							If result.Result <> IMethodResult.MethodResultStatus.Complete Then
 								Return result
 							End If
 						End If
@@ -707,14 +707,14 @@ Public Class BankAccountFormat
 							' DeleteRecord on the same object will then not take the
 							' already-deleted early return.
 							Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterargs, False, True)
-							If result.Result <> MethodResult.MethodResultStatus.Complete Then
+							If result.Result <> IMethodResult.MethodResultStatus.Complete Then
 								Return result
 							End If
 						End If
 					Next
 				End With	'filterargs
 
-				Return New MethodResult(MethodResult.MethodResultStatus.Complete)
+				Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
            End Select
 
        End Function	'SaveCheckedListData
@@ -908,7 +908,7 @@ Public Class BankAccountFormat
 
 		REM 'Can't Delete if Primary Key = 0
 		If value.Equals(0) Then
-			Return New MethodResult(MethodResult.MethodResultStatus.Invalid, "Unable to delete " & ClassNameAsWords & " record where BankAccountFormatId has not been specified.")
+			Return New MethodResult(IMethodResult.MethodResultStatus.Invalid, "Unable to delete " & ClassNameAsWords & " record where BankAccountFormatId has not been specified.")
 		End If
 
 		Dim errmsg As IMethodResult
@@ -920,11 +920,11 @@ Public Class BankAccountFormat
 					REM ' If in the data class all we need is a AcceptChanges if not done in the client side
 					If broadCastEvents Then Broadcast(zalbeRexAction.Delete, ID)
 					REM	--------------------------------------------
-					errmsg.Result = MethodResult.MethodResultStatus.Complete
+					errmsg.Result = IMethodResult.MethodResultStatus.Complete
 					REM	--------------------------------------------
 				Else
 					REM	--------------------------------------------
-					errmsg.Result = MethodResult.MethodResultStatus.ErrorNotUpdated
+					errmsg.Result = IMethodResult.MethodResultStatus.ErrorNotUpdated
 					REM	--------------------------------------------
 				End If
 				Return errmsg
@@ -939,22 +939,22 @@ Public Class BankAccountFormat
 
 					REM ' Test if already deleted
 					If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
-						Return New MethodResult(MethodResult.MethodResultStatus.Complete)
+						Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
 					End If
 
 					REM ' Exit on error
-					If errmsg.Result <> MethodResult.MethodResultStatus.Complete Then Return errmsg
+					If errmsg.Result <> IMethodResult.MethodResultStatus.Complete Then Return errmsg
 
 					REM ' Test the pre-delete and children pre-delete operations
 					REM ' NB should include tests for EnforceDelete flag
 					errmsg = DeleteRecordOK(value, True)
 					REM ' Exit on error
-					If errmsg.Result <> MethodResult.MethodResultStatus.Complete Then Return errmsg
+					If errmsg.Result <> IMethodResult.MethodResultStatus.Complete Then Return errmsg
 
 					REM ' Delete the children record(s) of this object
 					errmsg = DeleteChildren(CInt(value), broadCastEvents, ignoreWarnings)
 					REM ' Exit on error
-					If errmsg.Result <> MethodResult.MethodResultStatus.Complete Then Return errmsg
+					If errmsg.Result <> IMethodResult.MethodResultStatus.Complete Then Return errmsg
 
 					REM 'All Records with this key, should only be one
 					Dim filterArgs As New FilterArguments
@@ -977,7 +977,7 @@ Public Class BankAccountFormat
 					If broadCastEvents Then Broadcast(zalbeRexAction.Delete, value)
 
 					REM	--------------------------------------------
-					Return New MethodResult(MethodResult.MethodResultStatus.Complete)
+					Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
 					REM	--------------------------------------------
 
 				Catch ex As Exception
@@ -1011,16 +1011,16 @@ Public Class BankAccountFormat
 		REM '				MethodResultStatus.Invalid
 
 		Dim strTableName As String = ClassNameAsWords
-		Dim methResult As New MethodResult(MethodResult.MethodResultStatus.Invalid)
+		Dim methResult As New MethodResult(IMethodResult.MethodResultStatus.Invalid)
 
 		Select Case mSysArgs.ClientType
 			Case ISystemArguments.ClientTypeIndex.Client, ISystemArguments.ClientTypeIndex.WebClient
 				If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, methResult.ErrorMessage, methResult.WarningMessage, ignoreWarnings) Then
 					REM ' If in the data class all we need is a AcceptChanges if not done in the client side
-					methResult.Result = MethodResult.MethodResultStatus.Complete
+					methResult.Result = IMethodResult.MethodResultStatus.Complete
 				Else
 					REM	--------------------------------------------
-					methResult.Result = MethodResult.MethodResultStatus.Invalid
+					methResult.Result = IMethodResult.MethodResultStatus.Invalid
 					REM	--------------------------------------------
 				End If
 				Return methResult
@@ -1031,14 +1031,14 @@ Public Class BankAccountFormat
 					Return methResult
 				End If
 				If ignoreWarnings Then REM ' If ignoreWarnings then override the warning condition
-					Return New MethodResult(MethodResult.MethodResultStatus.Complete)
+					Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
 				End If
 				If Len(methResult.WarningMessage) > 0 Then REM ' First warning abort delete
 					Return methResult
 				End If
 
 				REM ' ---------------------------------------------------------------------------------
-				methResult.Result = MethodResult.MethodResultStatus.Complete
+				methResult.Result = IMethodResult.MethodResultStatus.Complete
 				Return methResult
 		End Select
 
@@ -1069,7 +1069,7 @@ Public Class BankAccountFormat
 
 			REM Delete any child dataobjects here
 
-			methresult = New MethodResult(MethodResult.MethodResultStatus.Complete)
+			methresult = New MethodResult(IMethodResult.MethodResultStatus.Complete)
 
 		Catch ex As Exception
 			methresult = New MethodResult("Error deleting child records for Bank Account Format", ex)
@@ -1112,7 +1112,7 @@ Public Class BankAccountFormat
 		' MethodResult.
 		Dim parentDB As BankAccountFormat = New BankAccountFormat(mSysArgs, mDbTransaction)
 		Dim result As IMethodResult = parentDB.OpenRecord(value)
-		If result.Result <> MethodResult.MethodResultStatus.Complete Then
+		If result.Result <> IMethodResult.MethodResultStatus.Complete Then
 			Throw New ApplicationException(result.ErrorMessage)
 		End If
 
@@ -1126,7 +1126,7 @@ Public Class BankAccountFormat
 
 		REM 'save as Me.field contents and mDataTable are different
 		result = parentDB.SaveRecord()
-		If result.Result <> MethodResult.MethodResultStatus.Complete Then
+		If result.Result <> IMethodResult.MethodResultStatus.Complete Then
 			Throw New ApplicationException(result.ErrorMessage)
 		End If
 

@@ -14,7 +14,7 @@ Imports Torvovia.Interfaces
 
 ''' <summary>
 ''' A business record for one way of filling bins: a unique code and a description, soft-deleted
-''' through DeletedDate. Windows and Web clients route saves, deletes and lists through
+''' through DeletedDate. WCF and Web clients route saves, deletes and lists through
 ''' DalvaVanProvider, and other client types run SQL directly.
 ''' </summary>
 <DataContract()> _
@@ -251,7 +251,7 @@ Public Class BinFillingMode
 
 #Region " Properties and Methods For Columns in Data Table: BinFillingMode "
 
-    <DisplayName("Code"), RadPropertyKey(TABLE_NAME, FieldNames.BinFillingModeCode), _
+    <ComponentModel.DisplayName("Code"), RadPropertyKey(TABLE_NAME, FieldNames.BinFillingModeCode), _
 StringLength(50), Required(ErrorMessage:="Code is required")> _
 Public Property BinFillingModeCode() As String
         Get
@@ -264,7 +264,7 @@ Public Property BinFillingModeCode() As String
         End Set
     End Property
 
-    <DisplayName("Description"), RadPropertyKey(TABLE_NAME, FieldNames.BinFillingModeDescription), _
+    <ComponentModel.DisplayName("Description"), RadPropertyKey(TABLE_NAME, FieldNames.BinFillingModeDescription), _
 StringLength(50), Required(ErrorMessage:="Description is required")> _
 Public Property BinFillingModeDescription() As String
         Get
@@ -277,7 +277,7 @@ Public Property BinFillingModeDescription() As String
         End Set
     End Property
 
-    <DisplayName("Deleted Date"), RadPropertyKey(TABLE_NAME, FieldNames.DeletedDate), _
+    <ComponentModel.DisplayName("Deleted Date"), RadPropertyKey(TABLE_NAME, FieldNames.DeletedDate), _
     DisplayFormat(DataFormatString:="{0:dd/MM/yy}")> _
     Public Property DeletedDate As Date
         Get
@@ -294,7 +294,7 @@ Public Property BinFillingModeDescription() As String
         End Set
     End Property
 
-    <DisplayName("Created Date Time"), RadPropertyKey(TABLE_NAME, FieldNames.CreatedDateTime), _
+    <ComponentModel.DisplayName("Created Date Time"), RadPropertyKey(TABLE_NAME, FieldNames.CreatedDateTime), _
     DisplayFormat(DataFormatString:="{0:dd/MM/yy}")> _
     Public ReadOnly Property CreatedDateTime As Date
         Get
@@ -306,7 +306,7 @@ Public Property BinFillingModeDescription() As String
         End Get
     End Property
 
-    <DisplayName("Concur Time Stamp"), RadPropertyKey(TABLE_NAME, FieldNames.ConcurTimeStamp), UIHint("HiddenInput")> _
+    <ComponentModel.DisplayName("Concur Time Stamp"), RadPropertyKey(TABLE_NAME, FieldNames.ConcurTimeStamp), UIHint("HiddenInput")> _
     Public Overrides Property ConcurTimeStamp() As Byte()
         Get
             If IsDBNull(mDataRow(FieldNames.ConcurTimeStamp)) Then
@@ -398,7 +398,7 @@ Public Property BinFillingModeDescription() As String
     Public Overrides Function OpenRecord(ByVal value As Object) As IMethodResult
         ' CInt turns Nothing into 0 as well, so both are refused without a query.
         If CInt(value) = 0 Then
-            Return New Torvovia.Core.MethodResult(MethodResult.MethodResultStatus.LoadRecordError, "Unable to open record where Id has not been specified.")
+            Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.LoadRecordError, "Unable to open record where Id has not been specified.")
         Else
             Dim filterArgs As New BinFillingMode.FilterArguments
             With filterArgs
@@ -464,20 +464,20 @@ Public Property BinFillingModeDescription() As String
             rAction = IObjectEvents.zalbeRexAction.Updated
         End If
 
-        ' Windows and Web clients hand the whole save to DalvaVanProvider. The local validation,
+        ' WCF and Web clients hand the whole save to DalvaVanProvider. The local validation,
         ' change check and audit below run only for other client types. Any failure from the
         ' provider is reported as RecordOutOfSync, with its text in ErrorMessage.
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
                 Dim providerMethodResult As New MethodResult
                 With providerMethodResult
                     If mSysArgs.DalvaVanProvider.SaveRecordData(DirectCast(Me, IDataObject), .ErrorMessage) Then
                         If broadCastEvents Then
                             Broadcast(rAction, ID)
                         End If
-                        .Result = MethodResult.MethodResultStatus.Success
+                        .Result = IMethodResult.MethodResultStatus.Success
                     Else
-                        .Result = MethodResult.MethodResultStatus.RecordOutOfSync
+                        .Result = IMethodResult.MethodResultStatus.RecordOutOfSync
                     End If
                 End With
                 Return providerMethodResult
@@ -501,7 +501,7 @@ Public Property BinFillingModeDescription() As String
                 ' Validation runs even when nothing changed, so an unchanged but invalid record
                 ' still returns its errors.
                 If Not HasChanges() Then
-                    Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                    Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 End If
 
                 Try
@@ -511,7 +511,7 @@ Public Property BinFillingModeDescription() As String
                     ' ReOpenRequired tells the caller to reload before trying again.
                     If ExecuteNonQuery(mSysArgs, mDbTransaction, dbCommand) = 0 Then
                         ReOpenRequired = True
-                        Return New MethodResult(MethodResult.MethodResultStatus.SaveRecordError)
+                        Return New MethodResult(IMethodResult.MethodResultStatus.SaveRecordError)
                     End If
 
                     ' Only an insert produces a new identity. On update, ReturnId just echoes
@@ -540,7 +540,7 @@ Public Property BinFillingModeDescription() As String
                     ' with this Id as WhereId, and IsTimeStampCurrent checks this Id.
                     OldId = ID
                     mbIsNew = False
-                    newMethodResult.Result = MethodResult.MethodResultStatus.Success
+                    newMethodResult.Result = IMethodResult.MethodResultStatus.Success
 
                 Catch ex As Exception
                     newMethodResult = New MethodResult("Error Saving Bin Filling Mode", ex)
@@ -560,13 +560,13 @@ Public Property BinFillingModeDescription() As String
       ) As IMethodResult
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
                 Dim methodResult As New MethodResult
                 With methodResult
                     If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, .ErrorMessage) Then
-                        .Result = MethodResult.MethodResultStatus.Success
+                        .Result = IMethodResult.MethodResultStatus.Success
                     Else
-                        .Result = MethodResult.MethodResultStatus.RecordOutOfSync
+                        .Result = IMethodResult.MethodResultStatus.RecordOutOfSync
                     End If
                 End With
                 Return methodResult
@@ -588,7 +588,7 @@ Public Property BinFillingModeDescription() As String
                             saveRecordMethodResult = SaveRecord(False)
                             ' The first failing save or delete is returned at once. Earlier adds
                             ' and deletes in the same call are not undone by this method.
-                            If saveRecordMethodResult.Result <> MethodResult.MethodResultStatus.Success Then
+                            If saveRecordMethodResult.Result <> IMethodResult.MethodResultStatus.Success Then
                                 Return saveRecordMethodResult
                             End If
                         End If
@@ -606,7 +606,7 @@ Public Property BinFillingModeDescription() As String
                             EnforceDelete = True
                             Dim deleteRecordsMethodResult As IMethodResult
                             deleteRecordsMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
-                            If deleteRecordsMethodResult.Result <> MethodResult.MethodResultStatus.Success Then
+                            If deleteRecordsMethodResult.Result <> IMethodResult.MethodResultStatus.Success Then
                                 Return deleteRecordsMethodResult
                             End If
                         Else
@@ -616,7 +616,7 @@ Public Property BinFillingModeDescription() As String
                 End With
 
                 '--Return Success
-                Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         End Select
     End Function
 
@@ -796,7 +796,7 @@ Public Property BinFillingModeDescription() As String
 #Region " Delete "
 
     ''' <summary>
-    ''' The value must be a nonzero Integer Id. For Windows and Web clients the provider does the
+    ''' The value must be a nonzero Integer Id. For WCF and Web clients the provider does the
     ''' work; otherwise the record is opened, checked, its children handled, and then the delete
     ''' command run.
     ''' </summary>
@@ -805,20 +805,20 @@ Public Property BinFillingModeDescription() As String
 
         ' Equals(0) is true only for a boxed Integer zero.
         If value.Equals(0) Then
-            Return New MethodResult(MethodResult.MethodResultStatus.LoadRecordError, "Unable to delete " & ClassNameAsWords & " record where BinFillingModeId has not been specified.")
+            Return New MethodResult(IMethodResult.MethodResultStatus.LoadRecordError, "Unable to delete " & ClassNameAsWords & " record where BinFillingModeId has not been specified.")
         End If
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
                 objmethodresult = New MethodResult
                 With objmethodresult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, .ErrorMessage) Then
                         If broadCastEvents Then
                             Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
                         End If
-                        .Result = MethodResult.MethodResultStatus.Success
+                        .Result = IMethodResult.MethodResultStatus.Success
                     Else
-                        .Result = MethodResult.MethodResultStatus.RecordOutOfSync
+                        .Result = IMethodResult.MethodResultStatus.RecordOutOfSync
                     End If
                 End With
                 Return objmethodresult
@@ -832,22 +832,22 @@ Public Property BinFillingModeDescription() As String
                     ' Success with no delete command run, unless EnforceDelete is set. The
                     ' comparison uses the database server's clock, not the local one.
                     If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
-                        Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                        Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 
-                    If objmethodresult.Result <> MethodResult.MethodResultStatus.Success Then
+                    If objmethodresult.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return objmethodresult
                     End If
 
                     ' The order is the OK check, then DeleteChildren, then the parent's delete
                     ' command. Any child rows are handled before the parent command runs.
                     objmethodresult = DeleteRecordOK(value, True)
-                    If objmethodresult.Result <> MethodResult.MethodResultStatus.Success Then
+                    If objmethodresult.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return objmethodresult
                     End If
 
                     objmethodresult = DeleteChildren(CType(value, Integer), broadCastEvents, ignoreWarnings)
-                    If objmethodresult.Result <> MethodResult.MethodResultStatus.Success Then
+                    If objmethodresult.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return objmethodresult
                     End If
 
@@ -870,7 +870,7 @@ Public Property BinFillingModeDescription() As String
                         Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
 
-                    Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                    Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
                     ' Only a SqlException with this ErrorCode gets the foreign-key message from
                     ' CoreApplication. Every other failure is reported with its own message.
@@ -891,15 +891,15 @@ Public Property BinFillingModeDescription() As String
     ''' <returns></returns>
     Public Overrides Function DeleteRecordOK(ByVal value As Object, ByVal ignoreWarnings As Boolean) As IMethodResult
         ' The result starts as LoadRecordError and only becomes Success once the checks pass.
-        Dim methodResult As New MethodResult(MethodResult.MethodResultStatus.LoadRecordError)
+        Dim methodResult As New MethodResult(IMethodResult.MethodResultStatus.LoadRecordError)
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
                 With methodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, .ErrorMessage, .WarningMessage, ignoreWarnings) Then
-                        .Result = MethodResult.MethodResultStatus.Success
+                        .Result = IMethodResult.MethodResultStatus.Success
                     Else
-                        .Result = MethodResult.MethodResultStatus.LoadRecordError
+                        .Result = IMethodResult.MethodResultStatus.LoadRecordError
                     End If
                 End With
                 Return methodResult
@@ -912,12 +912,12 @@ Public Property BinFillingModeDescription() As String
                     Return methodResult
                 End If
                 If ignoreWarnings Then
-                    Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                    Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 End If
                 If Len(methodResult.WarningMessage) > 0 Then
                     Return methodResult
                 End If
-                methodResult.Result = MethodResult.MethodResultStatus.Success
+                methodResult.Result = IMethodResult.MethodResultStatus.Success
                 Return methodResult
         End Select
     End Function
@@ -947,7 +947,7 @@ Public Property BinFillingModeDescription() As String
         ' This class has no child tables, so the result is always Success.
         Try
             'Return the method result object.
-            Return New MethodResult(MethodResult.MethodResultStatus.Success)
+            Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
             Return New MethodResult("Error deleting child records for Bin Filling Mode", ex)
         End Try
@@ -1046,7 +1046,7 @@ Public Property BinFillingModeDescription() As String
         Dim dt As DataTable
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
                 dt = mSysArgs.DalvaVanProvider.ListAsDataTable(DirectCast(Me, IDataObject), filterArgs)
             Case Else
                 Dim fetchSql, sortSQL, deletedCheck, whereSql As String
@@ -1169,7 +1169,7 @@ Public Property BinFillingModeDescription() As String
       ) As DataSet
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
                 Return mSysArgs.DalvaVanProvider.FetchDataSet(DirectCast(Me, IDataObject), fetchName, filterArgs)
             Case Else
                 Select Case fetchName
@@ -1185,7 +1185,7 @@ Public Property BinFillingModeDescription() As String
       ) As Boolean
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(DirectCast(Me, IDataObject), methodName, szData, errmsg)
             Case Else
                 Select Case methodName
@@ -1202,7 +1202,7 @@ Public Property BinFillingModeDescription() As String
       ) As Boolean
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(DirectCast(Me, IDataObject), fetchName, dsData, errMsg)
             Case Else
                 Select Case fetchName

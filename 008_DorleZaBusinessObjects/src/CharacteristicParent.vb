@@ -1,6 +1,5 @@
 Imports System.ComponentModel
 Imports System.Runtime.Serialization
-Imports DorleZa.BusinessObjects.CharacteristicParent.FieldNames
 Imports System.ComponentModel.DataAnnotations
 Imports Torvovia.Core
 Imports Torvovia.Interfaces

@@ -2,17 +2,17 @@ Imports System.ComponentModel.DataAnnotations
 Imports System.ComponentModel
 
 Public Class ChargeMethodToCharacteristicParentIndexData
-  Private _queryableItems As IQueryable(Of Models.ChargeMethodToCharacteristicParent)
+  Private _queryableItems As IQueryable(Of ChargeMethodToCharacteristicParent)
 
-  Public Sub SetData(queryableItems As IQueryable(Of Models.ChargeMethodToCharacteristicParent))
+  Public Sub SetData(queryableItems As IQueryable(Of ChargeMethodToCharacteristicParent))
     _queryableItems = queryableItems
   End Sub
 
-  Public ReadOnly Property PaginatedList As Torvovia.Core.Helpers.PaginatedList(Of Models.ChargeMethodToCharacteristicParent)
+  Public ReadOnly Property PaginatedList As Torvovia.Core.Helpers.PaginatedList(Of ChargeMethodToCharacteristicParent)
     Get
       ' A missing Page becomes 0, and a new list is built on every read. Call SetData first, or
       ' Nothing is passed as the query.
-      Return New Torvovia.Core.Helpers.PaginatedList(Of Models.ChargeMethodToCharacteristicParent)(_queryableItems, Page.GetValueOrDefault(), PageSize)
+      Return New Torvovia.Core.Helpers.PaginatedList(Of ChargeMethodToCharacteristicParent)(_queryableItems, Page.GetValueOrDefault(), PageSize)
     End Get
   End Property
 

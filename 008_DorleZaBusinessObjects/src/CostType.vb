@@ -257,7 +257,7 @@ Public Class CostType
 
 #Region " Overriden methods needing custom code. "
 
-    Public Overloads Overrides Function CreateInstanceOfFilterArguments() As Interfaces.IFilterArguments
+    Public Overloads Overrides Function CreateInstanceOfFilterArguments() As Torvovia.Interfaces.IFilterArguments
         Return New CostType.FilterArguments
     End Function
 
@@ -444,8 +444,8 @@ Public Class CostType
                         .AddNew()
                     Else
 
-                        Dim result As Interfaces.IMethodResult = .OpenRecord(ChargeMethodId)
-                        If result.Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then
+                        Dim result As Torvovia.Interfaces.IMethodResult = .OpenRecord(ChargeMethodId)
+                        If result.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
                             ' The cache is cleared before the throw, so the next read tries
                             ' again instead of returning a half-loaded object.
                             _chargeMethod = Nothing
@@ -629,7 +629,7 @@ Public Class CostType
 
     End Sub
 
-    Public Overrides Function RecordExists(filterArgs As Interfaces.IFilterArguments) As Boolean
+    Public Overrides Function RecordExists(filterArgs As Torvovia.Interfaces.IFilterArguments) As Boolean
 
         Return MyBase.RecordExists(filterArgs)
 
@@ -667,10 +667,10 @@ Public Class CostType
     ''' <summary>
     ''' Opens one record by its id through the same filter path as the other lookups.
     ''' </summary>
-    Public Overrides Function OpenRecord(value As Object) As Interfaces.IMethodResult
+    Public Overrides Function OpenRecord(value As Object) As Torvovia.Interfaces.IMethodResult
         '                                                       Opens the specific record matching the Id.
 
-        If CInt(value) = Nothing Then Return New MethodResult(Interfaces.IMethodResult.MethodResultStatus.Failure, "Unable to open record where Id has not been specified.")
+        If CInt(value) = Nothing Then Return New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Failure, "Unable to open record where Id has not been specified.")
 
         Dim filterArgs As New CostType.FilterArguments
         With filterArgs
@@ -683,7 +683,7 @@ Public Class CostType
     End Function
 
 
-    Public Overrides Function OpenRecordByFilterArguments(filterArgs As Interfaces.IFilterArguments) As Interfaces.IMethodResult
+    Public Overrides Function OpenRecordByFilterArguments(filterArgs As Torvovia.Interfaces.IFilterArguments) As Torvovia.Interfaces.IMethodResult
 
         Return MyBase.OpenRecordByFilterArguments(filterArgs)
 
@@ -694,7 +694,7 @@ Public Class CostType
     ''' Opens by code. Because the filter is cleared first, a deleted record with that code can
     ''' also be opened.
     ''' </summary>
-    Public Function OpenRecordByCostTypeCode(costTypeCode As String) As Interfaces.IMethodResult
+    Public Function OpenRecordByCostTypeCode(costTypeCode As String) As Torvovia.Interfaces.IMethodResult
         '                                                       Opens the specific record matching the Code.
 
         Dim filterArgs As New CostType.FilterArguments
@@ -720,23 +720,23 @@ Public Class CostType
     End Function
 
 
-    Public Overrides Function SaveRecord() As Interfaces.IMethodResult
+    Public Overrides Function SaveRecord() As Torvovia.Interfaces.IMethodResult
 
         Return MyBase.SaveRecord()
 
     End Function
 
 
-    Public Overrides Function SaveRecord(broadCastEvents As Boolean) As Interfaces.IMethodResult
+    Public Overrides Function SaveRecord(broadCastEvents As Boolean) As Torvovia.Interfaces.IMethodResult
 
 
         SaveRecord = New MethodResult
 
-        Dim softAction As Interfaces.IObjectEvents.zalbeRexAction
+        Dim softAction As Torvovia.Interfaces.IObjectEvents.zalbeRexAction
         If mbIsNew Then
-            softAction = Interfaces.IObjectEvents.zalbeRexAction.add
+            softAction = Torvovia.Interfaces.IObjectEvents.zalbeRexAction.add
         Else
-            softAction = Interfaces.IObjectEvents.zalbeRexAction.change
+            softAction = Torvovia.Interfaces.IObjectEvents.zalbeRexAction.change
         End If
 
         ' Only the SQLDirect and WindowsServiceLayer client types hand the save to
@@ -744,15 +744,15 @@ Public Class CostType
         ' SQL below never run in this class, so a change to the Else branch does not reach
         ' those clients.
         Select Case mSysArgs.ClientType
-            Case Interfaces.ISystemArguments.ClientTypeIndex.SQLDirect, Interfaces.ISystemArguments.ClientTypeIndex.WindowsServiceLayer
+            Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.SQLDirect, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WindowsServiceLayer
 
                 Dim outcome As New MethodResult
                 Dim ok As Boolean = mSysArgs.DalvaVanProvider.SaveRecordData(Me, outcome.ErrorMessage)
                 If ok Then
                     If broadCastEvents Then Me.Broadcast(softAction, ID)
-                    outcome.Result = Interfaces.IMethodResult.MethodResultStatus.Success
+                    outcome.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
-                    outcome.Result = Interfaces.IMethodResult.MethodResultStatus.ServiceFailure
+                    outcome.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.ServiceFailure
                 End If
                 Return outcome
 
@@ -760,7 +760,7 @@ Public Class CostType
 
                 ReOpenRequired = False
 
-                Dim validateErrors As List(Of Interfaces.IValidateRecordResult) = ValidateRecord()
+                Dim validateErrors As List(Of Torvovia.Interfaces.IValidateRecordResult) = ValidateRecord()
                 ValidateRecordUsingDatabase(validateErrors)
                 If validateErrors.Count > 0 Then
                     Return New MethodResult(validateErrors)
@@ -769,7 +769,7 @@ Public Class CostType
                 ' This returns before any SQL runs when nothing has changed. Validation has
                 ' already run, so an unchanged record with a duplicate code still reports
                 ' errors.
-                If Not HasChanges Then Return New MethodResult(Interfaces.IMethodResult.MethodResultStatus.Success)
+                If Not HasChanges Then Return New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
 
                 Try
                     Dim saveDBCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
@@ -781,7 +781,7 @@ Public Class CostType
                     ' before trying again; nothing in mDataRow has been altered at this point.
                     If rowsAffected = 0 Then
                         ReOpenRequired = True
-                        Return New MethodResult(Interfaces.IMethodResult.MethodResultStatus.ConcurrencyFailure)
+                        Return New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.ConcurrencyFailure)
                     End If
 
                     If mbIsNew Then
@@ -805,7 +805,7 @@ Public Class CostType
                     ' a second save would target id 0.
                     OldId = ID
                     mbIsNew = False
-                    SaveRecord.Result = Interfaces.IMethodResult.MethodResultStatus.Success
+                    SaveRecord.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
 
                 Catch ex As Exception
                     SaveRecord = New MethodResult("Error Saving Cost Type", ex)
@@ -816,20 +816,20 @@ Public Class CostType
     End Function
 
 
-    Public Overrides Function SaveCheckedListData(datObject As Interfaces.IDataObject, parentObjectTypeName As String, parentId As Object, checkedValues() As Object, unCheckedValues() As Object, optionalArgument As Object) As Interfaces.IMethodResult
+    Public Overrides Function SaveCheckedListData(datObject As Torvovia.Interfaces.IDataObject, parentObjectTypeName As String, parentId As Object, checkedValues() As Object, unCheckedValues() As Object, optionalArgument As Object) As Torvovia.Interfaces.IMethodResult
         '
         '           CheckedValues/unCheckedValues is an array of "other" object Ids. So this is a delete/insert routine
         '
 
         Select Case mSysArgs.ClientType
-            Case Interfaces.ISystemArguments.ClientTypeIndex.SQLDirect, Interfaces.ISystemArguments.ClientTypeIndex.WindowsServiceLayer
+            Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.SQLDirect, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WindowsServiceLayer
 
                 Dim outcome As New MethodResult
                 Dim ok As Boolean = mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, outcome.ErrorMessage)
                 If ok Then
-                    outcome.Result = Interfaces.IMethodResult.MethodResultStatus.Success
+                    outcome.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
-                    outcome.Result = Interfaces.IMethodResult.MethodResultStatus.ServiceFailure
+                    outcome.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.ServiceFailure
                 End If
                 Return outcome
 
@@ -845,8 +845,8 @@ Public Class CostType
 
                         If Not RecordExists(filterArgs) Then
                             AddNew()
-                            Dim result As Interfaces.IMethodResult = SaveRecord(False)
-                            If result.Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then
+                            Dim result As Torvovia.Interfaces.IMethodResult = SaveRecord(False)
+                            If result.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
                                 Return result
                             End If
                         End If
@@ -860,8 +860,8 @@ Public Class CostType
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays set on this instance after the call.
                             Me.EnforceDelete = True
-                            Dim result As Interfaces.IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
-                            If result.Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then
+                            Dim result As Torvovia.Interfaces.IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
+                            If result.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
                                 Return result
                             End If
                         End If
@@ -870,7 +870,7 @@ Public Class CostType
                     Next iLoop
                 End With
 
-                Return New MethodResult(Interfaces.IMethodResult.MethodResultStatus.Success)
+                Return New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
 
         End Select
 
@@ -1027,7 +1027,7 @@ Public Class CostType
     ''' Runs after ValidateRecord and adds to the same list. Any entry here stops the save
     ''' before SQL is built.
     ''' </summary>
-    Protected Overridable Sub ValidateRecordUsingDatabase(errors As List(Of Interfaces.IValidateRecordResult))
+    Protected Overridable Sub ValidateRecordUsingDatabase(errors As List(Of Torvovia.Interfaces.IValidateRecordResult))
 
         Dim filterArgs As New CostType.FilterArguments
         With filterArgs
@@ -1065,22 +1065,22 @@ Public Class CostType
 
     End Function
 
-    Public Overrides Function DeleteRecord(value As Object, broadCastEvents As Boolean, ignoreWarnings As Boolean) As Interfaces.IMethodResult
+    Public Overrides Function DeleteRecord(value As Object, broadCastEvents As Boolean, ignoreWarnings As Boolean) As Torvovia.Interfaces.IMethodResult
 
         '                                                       Performs an optional check on Warnings before running delete.
 
-        If value.Equals(0) Then Return New MethodResult(Interfaces.IMethodResult.MethodResultStatus.Failure, "Unable to delete " & Me.ClassNameAsWords & " & record where CostTypeId has not been specified.")
+        If value.Equals(0) Then Return New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Failure, "Unable to delete " & Me.ClassNameAsWords & " & record where CostTypeId has not been specified.")
 
         Select Case mSysArgs.ClientType
-            Case Interfaces.ISystemArguments.ClientTypeIndex.SQLDirect, Interfaces.ISystemArguments.ClientTypeIndex.WindowsServiceLayer
+            Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.SQLDirect, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WindowsServiceLayer
 
                 Dim outcome As New MethodResult
                 Dim ok As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, outcome.ErrorMessage)
                 If ok Then
-                    If broadCastEvents Then Me.Broadcast(Interfaces.IObjectEvents.zalbeRexAction.delete, ID)
-                    outcome.Result = Interfaces.IMethodResult.MethodResultStatus.Success
+                    If broadCastEvents Then Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.delete, ID)
+                    outcome.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
-                    outcome.Result = Interfaces.IMethodResult.MethodResultStatus.ServiceFailure
+                    outcome.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.ServiceFailure
                 End If
 
                 Return outcome
@@ -1095,20 +1095,20 @@ Public Class CostType
                     ' reported as a success and left as it is. Only EnforceDelete lets such a
                     ' record go on to the delete command.
                     If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
-                        Return New MethodResult(Interfaces.IMethodResult.MethodResultStatus.Success)
+                        Return New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
                         'Calling Code can catch this condition rather than re-calling with enforce delete to get this far.
                     End If
 
-                    If DeleteRecord.Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then Return DeleteRecord
+                    If DeleteRecord.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Return DeleteRecord
 
                     ' Warnings are always ignored at this point, whatever ignoreWarnings the
                     ' caller passed. Only the errors from DeleteRecordOK, such as a
                     ' system-defined id, stop the delete.
                     DeleteRecord = DeleteRecordOK(value, True)
-                    If DeleteRecord.Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then Return DeleteRecord
+                    If DeleteRecord.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Return DeleteRecord
 
                     DeleteRecord = DeleteChildren(CInt(value), broadCastEvents, ignoreWarnings)
-                    If DeleteRecord.Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then Return DeleteRecord
+                    If DeleteRecord.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Return DeleteRecord
 
                     Dim filterArgs As New CostType.FilterArguments
                     With filterArgs
@@ -1127,9 +1127,9 @@ Public Class CostType
                     Me.DeleteRecordAudit()
 
 
-                    If broadCastEvents Then Me.Broadcast(Interfaces.IObjectEvents.zalbeRexAction.delete, value)
+                    If broadCastEvents Then Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.delete, value)
 
-                    Return New MethodResult(Interfaces.IMethodResult.MethodResultStatus.Success)
+                    Return New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
 
@@ -1155,18 +1155,18 @@ Public Class CostType
     ''' <summary>
     ''' Starts as a failure and only becomes a success on the paths that set it.
     ''' </summary>
-    Public Overrides Function DeleteRecordOK(value As Object, ignoreWarnings As Boolean) As Interfaces.IMethodResult
+    Public Overrides Function DeleteRecordOK(value As Object, ignoreWarnings As Boolean) As Torvovia.Interfaces.IMethodResult
 
-        DeleteRecordOK = New MethodResult(Interfaces.IMethodResult.MethodResultStatus.Failure)
+        DeleteRecordOK = New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Failure)
 
         Select Case mSysArgs.ClientType
-            Case Interfaces.ISystemArguments.ClientTypeIndex.SQLDirect, Interfaces.ISystemArguments.ClientTypeIndex.WindowsServiceLayer
+            Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.SQLDirect, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WindowsServiceLayer
 
                 Dim ok As Boolean = mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, DeleteRecordOK.ErrorMessage, DeleteRecordOK.WarningMessage, ignoreWarnings)
                 If ok Then
-                    DeleteRecordOK.Result = Interfaces.IMethodResult.MethodResultStatus.Success
+                    DeleteRecordOK.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
-                    DeleteRecordOK.Result = Interfaces.IMethodResult.MethodResultStatus.Failure
+                    DeleteRecordOK.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Failure
                 End If
 
             Case Else
@@ -1184,28 +1184,28 @@ Public Class CostType
 
                 ElseIf ignoreWarnings Then
                     '                                               Not checking warnings (ie first pass), so exit with success given error test has already passed.
-                    Return New MethodResult(Interfaces.IMethodResult.MethodResultStatus.Success)
+                    Return New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
 
                 ElseIf Len(DeleteRecordOK.WarningMessage) > 0 Then
                     Return DeleteRecordOK
 
                 End If
 
-                DeleteRecordOK.Result = Interfaces.IMethodResult.MethodResultStatus.Success
+                DeleteRecordOK.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Return DeleteRecordOK
 
         End Select
 
     End Function
 
-    Public Overrides Function DeleteRecordsByIds(ids As Object(), broadCastEvents As Boolean, ignoreWarnings As Boolean, allowEnforcedDelete As Boolean) As Interfaces.IMethodResult
+    Public Overrides Function DeleteRecordsByIds(ids As Object(), broadCastEvents As Boolean, ignoreWarnings As Boolean, allowEnforcedDelete As Boolean) As Torvovia.Interfaces.IMethodResult
 
         ' The worker instance is built without mDbTransaction.
         Return DeleteRecordsByIds(New CostType(mSysArgs), ids, broadCastEvents, ignoreWarnings, allowEnforcedDelete)
 
     End Function
 
-    Public Overrides Function DeleteAllRecords() As Interfaces.IMethodResult
+    Public Overrides Function DeleteAllRecords() As Torvovia.Interfaces.IMethodResult
         '                                                       Deletes ALL records. Use with caution - typically for implementing secure purge routines.
 
         Dim filterArgs As New CostType.FilterArguments
@@ -1217,12 +1217,12 @@ Public Class CostType
     ''' <summary>
     ''' There are no child tables to clear. This always returns success.
     ''' </summary>
-    Protected Overrides Function DeleteChildren(value As Object, broadCastEvents As Boolean, ignoreWarnings As Boolean) As Interfaces.IMethodResult
+    Protected Overrides Function DeleteChildren(value As Object, broadCastEvents As Boolean, ignoreWarnings As Boolean) As Torvovia.Interfaces.IMethodResult
         '                                                       Can override from call to Delete.
 
         Try
 
-            DeleteChildren = New MethodResult(Interfaces.IMethodResult.MethodResultStatus.Success)
+            DeleteChildren = New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
 
@@ -1242,7 +1242,7 @@ Public Class CostType
         Return filterArgs
     End Function
 
-    Public Function DeleteRecordsByChargeMethodId(value As Integer, bBroadCastEvents As Boolean, bIgnoreWarnings As Boolean) As Interfaces.IMethodResult
+    Public Function DeleteRecordsByChargeMethodId(value As Integer, bBroadCastEvents As Boolean, bIgnoreWarnings As Boolean) As Torvovia.Interfaces.IMethodResult
 
         Dim filterArgs As CostType.FilterArguments = GetDeleteFilterArguments()
         filterArgs.ChargeMethodId() = value
@@ -1256,8 +1256,8 @@ Public Class CostType
         ' This works on a separate instance, so the caller's own row and its unsaved edits are
         ' not touched. The caller must reopen the record to see the cleared DeletedDate.
         Dim classInstance As New CostType(mSysArgs, mDbTransaction)
-        Dim result As Interfaces.IMethodResult = classInstance.OpenRecord(value)
-        If result.Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then
+        Dim result As Torvovia.Interfaces.IMethodResult = classInstance.OpenRecord(value)
+        If result.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
             ' Reactivation reports failure by throwing ApplicationException, not by returning
             ' a MethodResult.
             Throw New ApplicationException(result.ErrorMessage)
@@ -1269,7 +1269,7 @@ Public Class CostType
         ' This save goes through the full SaveRecord path. A reactivated record whose code now
         ' clashes with an active one fails here with the duplicate-code error.
         result = classInstance.SaveRecord()
-        If result.Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then
+        If result.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
             Throw New ApplicationException(result.ErrorMessage)
         End If
 
@@ -1296,7 +1296,7 @@ Public Class CostType
 
     End Function
 
-    Private Function CostTypes(filterArgs As Interfaces.IFilterArguments) As IQueryable(Of CostType)
+    Private Function CostTypes(filterArgs As Torvovia.Interfaces.IFilterArguments) As IQueryable(Of CostType)
 
         Dim result As New List(Of BusinessObjects.CostType)
 
@@ -1334,10 +1334,10 @@ Public Class CostType
 
     End Function
 
-    Public Overrides Function ListAsDataTable(filterArgs As Interfaces.IFilterArguments) As DataTable
+    Public Overrides Function ListAsDataTable(filterArgs As Torvovia.Interfaces.IFilterArguments) As DataTable
 
         Select Case mSysArgs.ClientType
-            Case Interfaces.ISystemArguments.ClientTypeIndex.SQLDirect, Interfaces.ISystemArguments.ClientTypeIndex.WindowsServiceLayer
+            Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.SQLDirect, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WindowsServiceLayer
                 '                                                           Get The data - then assemble it into the return datatable.
                 Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
 
@@ -1379,7 +1379,7 @@ Public Class CostType
 
     End Function
 
-    Public Overrides Function FetchListForComboControl(filterArgs As Interfaces.IFilterArguments) As System.Data.DataTable
+    Public Overrides Function FetchListForComboControl(filterArgs As Torvovia.Interfaces.IFilterArguments) As System.Data.DataTable
 
         Dim listSQL As String
         Dim listSQL_orderby As String
@@ -1434,14 +1434,14 @@ Public Class CostType
     End Function
 
 
-    Public Overrides Function FetchList(filterArgs As Interfaces.IFilterArguments) As Object
+    Public Overrides Function FetchList(filterArgs As Torvovia.Interfaces.IFilterArguments) As Object
 
         Dim orderBySql As String = String.Empty                                     '   This is a flat Fetch list. So flag as intended not a hierarchical display.
         Return FetchList(filterArgs, orderBySql)
 
     End Function
 
-    Public Overrides Function FetchList(filterArgs As Interfaces.IFilterArguments, orderBySql As String) As Object
+    Public Overrides Function FetchList(filterArgs As Torvovia.Interfaces.IFilterArguments, orderBySql As String) As Object
 
         If filterArgs Is Nothing Then filterArgs = New CostType.FilterArguments
 
@@ -1479,11 +1479,11 @@ Public Class CostType
 
     End Function
 
-    Public Overrides Function FetchDataSet(fetchName As String, filterArgs As Interfaces.IFilterArguments) As System.Data.DataSet
+    Public Overrides Function FetchDataSet(fetchName As String, filterArgs As Torvovia.Interfaces.IFilterArguments) As System.Data.DataSet
 
         '    Make this a separate file if it gets to big.
         Select Case mSysArgs.ClientType
-            Case Interfaces.ISystemArguments.ClientTypeIndex.SQLDirect, Interfaces.ISystemArguments.ClientTypeIndex.WindowsServiceLayer
+            Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.SQLDirect, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WindowsServiceLayer
                 '                                                           Get The data - then assemble it into the return datatable.
                 Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
 
@@ -1503,7 +1503,7 @@ Public Class CostType
     Public Overrides Function PerformGenericOperation(methodName As String, szData As String, ByRef errmsg As String) As Boolean
 
         Select Case mSysArgs.ClientType
-            Case Interfaces.ISystemArguments.ClientTypeIndex.SQLDirect, Interfaces.ISystemArguments.ClientTypeIndex.WindowsServiceLayer
+            Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.SQLDirect, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WindowsServiceLayer
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
 
             Case Else
@@ -1525,7 +1525,7 @@ Public Class CostType
     Public Overrides Function PerformGenericOperation(fetchName As String, dsData As System.Data.DataSet, ByRef errMsg As String) As Boolean
 
         Select Case mSysArgs.ClientType
-            Case Interfaces.ISystemArguments.ClientTypeIndex.SQLDirect, Interfaces.ISystemArguments.ClientTypeIndex.WindowsServiceLayer
+            Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.SQLDirect, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WindowsServiceLayer
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
             Case Else
 
@@ -1556,7 +1556,7 @@ Public Class CostType
     End Function
 
 
-    Private Function ListAsCostTypes(filterArgs As Interfaces.IFilterArguments) As Generic.List(Of BusinessObjects.CostType)
+    Private Function ListAsCostTypes(filterArgs As Torvovia.Interfaces.IFilterArguments) As Generic.List(Of BusinessObjects.CostType)
 
         Dim result As New List(Of BusinessObjects.CostType)
 
@@ -1702,16 +1702,16 @@ Public Class CostType
     Public Sub New()
         MyBase.New()
     End Sub
-    Public Sub New(sysArgs As Interfaces.ISystemArguments)
+    Public Sub New(sysArgs As Torvovia.Interfaces.ISystemArguments)
         MyBase.New(sysArgs)
     End Sub
     Public Sub New(transaction As DbTransaction)
         MyBase.New(transaction)
     End Sub
-    Public Sub New(sysArgs As Interfaces.ISystemArguments, transaction As DbTransaction)
+    Public Sub New(sysArgs As Torvovia.Interfaces.ISystemArguments, transaction As DbTransaction)
         MyBase.New(sysArgs, transaction)
     End Sub
-    Protected Overrides Sub NewCommon(sysArgs As Interfaces.ISystemArguments, transaction As DbTransaction)
+    Protected Overrides Sub NewCommon(sysArgs As Torvovia.Interfaces.ISystemArguments, transaction As DbTransaction)
         MyBase.NewCommon(sysArgs, transaction)
         Me.ClassNameAsWords = CostType.ClassNameToText
         ' UsesDeletedDate marks this type as soft-deleted: deletion and reactivation work
@@ -1820,9 +1820,9 @@ Public Class CostType
 
 #Region " Validate Record "
 
-    Public Overrides Function ValidateRecord() As List(Of Interfaces.IValidateRecordResult)
+    Public Overrides Function ValidateRecord() As List(Of Torvovia.Interfaces.IValidateRecordResult)
 
-        ValidateRecord = New List(Of Interfaces.IValidateRecordResult)
+        ValidateRecord = New List(Of Torvovia.Interfaces.IValidateRecordResult)
 
 
         If String.IsNullOrEmpty(CostTypeCode) Then ValidateRecord.Add(New ValidateRecordResult(CostType.FieldNames.CostTypeCode, "Code must be specified."))

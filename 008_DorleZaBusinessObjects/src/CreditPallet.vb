@@ -10,7 +10,6 @@ Imports System.Data.SqlClient
 Imports System.Text
 Imports System.ComponentModel.DataAnnotations
 
-Imports Torvovia.Interfaces.IFilterArguments
 <DataContract()> _
 Public Class CreditPallet
   Inherits Torvovia.Core.BaseBusinessClass

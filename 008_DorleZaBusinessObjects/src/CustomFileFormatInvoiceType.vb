@@ -7,7 +7,7 @@ Imports System.Text
 Imports Torvovia.Core
 Imports Torvovia.Core.Data
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IObjectEvents
+Imports zalbeRexAction = Torvovia.Interfaces.IObjectEvents.zalbeRexAction
 Imports Microsoft.Practices.EnterpriseLibrary.Data
 
 <DataContract>

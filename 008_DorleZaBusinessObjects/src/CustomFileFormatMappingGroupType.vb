@@ -809,7 +809,7 @@ Public Class CustomFileFormatMappingGroupType
                         Throw New NotImplementedException("filterArgs.OptionalStringArgument not supported.")
                 End Select
                 Dim whereSql As String = CreateWhereFromArrayList(filterArgs)
-                Using dbCommand As Data.Common.DbCommand = CreateCommand(mDb, mDbTransaction, filterArgs, selectSql, whereSql, orderBySql, groupBySql)
+                Using dbCommand As Global.System.Data.Common.DbCommand = CreateCommand(mDb, mDbTransaction, filterArgs, selectSql, whereSql, orderBySql, groupBySql)
                     Return ExecuteDataTable(mSysArgs, mDbTransaction, dbCommand)
                 End Using
 
@@ -1043,15 +1043,15 @@ Public Class CustomFileFormatMappingGroupType
         MyBase.New(sysArgs)
     End Sub
 
-    Sub New(ByVal transaction As Data.Common.DbTransaction)
+    Sub New(ByVal transaction As Global.System.Data.Common.DbTransaction)
         MyBase.New(transaction)
     End Sub
 
-    Sub New(sysArgs As ISystemArguments, transaction As Data.Common.DbTransaction)
+    Sub New(sysArgs As ISystemArguments, transaction As Global.System.Data.Common.DbTransaction)
         MyBase.New(sysArgs, transaction)
     End Sub
 
-    Protected Overrides Sub NewCommon(ByVal sysArgs As ISystemArguments, transaction As Data.Common.DbTransaction)
+    Protected Overrides Sub NewCommon(ByVal sysArgs As ISystemArguments, transaction As Global.System.Data.Common.DbTransaction)
         MyBase.NewCommon(sysArgs, transaction)
         ' ClassNameAsWords feeds the delete failure messages, and UsesDeletedDate marks this
         ' table as soft-deleting through DeletedDate.

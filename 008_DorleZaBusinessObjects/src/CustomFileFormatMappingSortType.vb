@@ -26,11 +26,11 @@ Public Class CustomFileFormatMappingSortType : Inherits BaseBusinessClass
         MyBase.new(sysArgs)
     End Sub
 
-    Public Sub New(transaction As Data.Common.DbTransaction)
+    Public Sub New(transaction As Global.System.Data.Common.DbTransaction)
         MyBase.new(transaction)
     End Sub
 
-    Public Sub New(sysArgs As ISystemArguments, transaction As Data.Common.DbTransaction)
+    Public Sub New(sysArgs As ISystemArguments, transaction As Global.System.Data.Common.DbTransaction)
         MyBase.new(sysArgs, transaction)
     End Sub
 
@@ -38,7 +38,7 @@ Public Class CustomFileFormatMappingSortType : Inherits BaseBusinessClass
     ''' ClassNameAsWords feeds messages such as the delete failure text. UsesDeletedDate marks
     ''' this type as having a DeletedDate column.
     ''' </summary>
-    Protected Overrides Sub NewCommon(sysArgs As ISystemArguments, transaction As Data.Common.DbTransaction)
+    Protected Overrides Sub NewCommon(sysArgs As ISystemArguments, transaction As Global.System.Data.Common.DbTransaction)
         MyBase.NewCommon(sysArgs, transaction)
         ClassNameAsWords = ClassNameToText
         UsesDeletedDate = True
@@ -487,8 +487,8 @@ Public Class CustomFileFormatMappingSortType : Inherits BaseBusinessClass
     ''' The command type follows mbIsNew, while bIsInsert only sets the timestamp parameter
     ''' direction. SaveRecord passes mbIsNew, so the two agree.
     ''' </summary>
-    Protected Overrides Function SaveRecordDbCommandCreate(ByRef myDb As Microsoft.Practices.EnterpriseLibrary.Data.Database, bIsInsert As Boolean) As Data.Common.DbCommand
-        Dim result As Data.Common.DbCommand
+    Protected Overrides Function SaveRecordDbCommandCreate(ByRef myDb As Microsoft.Practices.EnterpriseLibrary.Data.Database, bIsInsert As Boolean) As Global.System.Data.Common.DbCommand
+        Dim result As Global.System.Data.Common.DbCommand
         If mbIsNew Then
             result = CreateInsertDbCommand(myDb)
         Else
@@ -502,7 +502,7 @@ Public Class CustomFileFormatMappingSortType : Inherits BaseBusinessClass
     ''' Only description and DeletedDate are written; the id is an identity column. The trailing
     ''' SELECT runs in the same batch so SCOPE_IDENTITY still refers to this insert.
     ''' </summary>
-    Protected Overrides Function CreateInsertDbCommand(myDb As Microsoft.Practices.EnterpriseLibrary.Data.Database) As Data.Common.DbCommand
+    Protected Overrides Function CreateInsertDbCommand(myDb As Microsoft.Practices.EnterpriseLibrary.Data.Database) As Global.System.Data.Common.DbCommand
         Dim sql = New StringBuilder
         sql.Append("INSERT INTO [dbo].[CustomFileFormatMappingSortType](")
         sql.Append(DISPLAY_FIELDNAME)
@@ -514,7 +514,7 @@ Public Class CustomFileFormatMappingSortType : Inherits BaseBusinessClass
         Return myDb.GetSqlStringCommand(sql.ToString)
     End Function
 
-    Protected Overrides Function CreateUpdateDbCommand(myDb As Microsoft.Practices.EnterpriseLibrary.Data.Database) As Data.Common.DbCommand
+    Protected Overrides Function CreateUpdateDbCommand(myDb As Microsoft.Practices.EnterpriseLibrary.Data.Database) As Global.System.Data.Common.DbCommand
         Dim sql = New StringBuilder
         sql.Append("UPDATE [dbo].[CustomFileFormatMappingSortType] SET ")
         sql.Append(SaveRecordUpdateSQLGet())
@@ -530,7 +530,7 @@ Public Class CustomFileFormatMappingSortType : Inherits BaseBusinessClass
     ''' provider throws InvalidCastException. On update the timestamp is InputOutput: it carries
     ''' the loaded value into the WHERE and returns the new one.
     ''' </summary>
-    Protected Overrides Sub SaveRecordDbCommandCreateAddParameters(ByRef myDb As Microsoft.Practices.EnterpriseLibrary.Data.Database, myDbCommand As Data.Common.DbCommand, bIsInsert As Boolean)
+    Protected Overrides Sub SaveRecordDbCommandCreateAddParameters(ByRef myDb As Microsoft.Practices.EnterpriseLibrary.Data.Database, myDbCommand As Global.System.Data.Common.DbCommand, bIsInsert As Boolean)
         myDb.AddInParameter(myDbCommand, DISPLAY_FIELDNAME, DbType.String, CustomFileFormatMappingSortTypeDescription)
         myDb.AddInParameter(myDbCommand, "DeletedDate", DbType.DateTime, DeletedDate)
         Dim ConcurTimeStampParam = DirectCast(myDbCommand, SqlClient.SqlCommand).Parameters.Add("@ConcurTimeStamp", SqlDbType.Binary, 14)
@@ -601,7 +601,7 @@ Public Class CustomFileFormatMappingSortType : Inherits BaseBusinessClass
     Public Overrides Function DeleteRecord(value As Object, broadCastEvents As Boolean, ignoreWarnings As Boolean) As IMethodResult
         If value.Equals(0) Then
             Return New MethodResult(
-                       MethodResult.MethodResultStatus.Failed,
+                       IMethodResult.MethodResultStatus.Failed,
                        "Unable to delete " & ClassNameAsWords & " & record where CustomFileFormatMappingSortTypeId has not been specified.")
         End If
 
@@ -628,7 +628,7 @@ Public Class CustomFileFormatMappingSortType : Inherits BaseBusinessClass
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 
-                    If mr.Result <> MethodResult.MethodResultStatus.Success Then
+                    If mr.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return mr
                     End If
 
@@ -636,12 +636,12 @@ Public Class CustomFileFormatMappingSortType : Inherits BaseBusinessClass
                     ' DeleteRecordOK stop the delete. The caller's ignoreWarnings goes to
                     ' DeleteChildren.
                     mr = DeleteRecordOK(value, True)
-                    If mr.Result <> MethodResult.MethodResultStatus.Success Then
+                    If mr.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return mr
                     End If
 
                     mr = DeleteChildren(CInt(value), broadCastEvents, ignoreWarnings)
-                    If mr.Result <> MethodResult.MethodResultStatus.Success Then
+                    If mr.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return mr
                     End If
 
@@ -682,18 +682,18 @@ Public Class CustomFileFormatMappingSortType : Inherits BaseBusinessClass
     ''' </summary>
     Public Overrides Function DeleteRecordOK(value As Object, ignoreWarnings As Boolean) As IMethodResult
 
-        Dim result = New MethodResult(MethodResult.MethodResultStatus.Failed)
+        Dim result = New MethodResult(IMethodResult.MethodResultStatus.Failed)
 
         Select Case mSysArgs.ClientType
 
             Case ISystemArguments.ClientTypeIndex.AzureDb, ISystemArguments.ClientTypeIndex.LocalService
 
                 If Not mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, result.ErrorMessage, result.WarningMessage, ignoreWarnings) Then
-                    result.Result = MethodResult.MethodResultStatus.Failed
+                    result.Result = IMethodResult.MethodResultStatus.Failed
                     Return result
                 End If
 
-                result.Result = MethodResult.MethodResultStatus.Success
+                result.Result = IMethodResult.MethodResultStatus.Success
                 Return result
 
             Case Else
@@ -704,13 +704,13 @@ Public Class CustomFileFormatMappingSortType : Inherits BaseBusinessClass
                     Return result
                 End If
                 If ignoreWarnings Then
-                    Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                    Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 End If
                 If Len(result.WarningMessage) > 0 Then
                     Return result
                 End If
 
-                result.Result = MethodResult.MethodResultStatus.Success
+                result.Result = IMethodResult.MethodResultStatus.Success
                 Return result
 
         End Select
@@ -1073,11 +1073,11 @@ Public Class CustomFileFormatMappingSortType : Inherits BaseBusinessClass
     Protected Overrides Sub mDataTableInit()
         mDataTable = New DataTable
         With mDataTable.Columns
-            .Add(New Data.DataColumn("CustomFileFormatMappingSortTypeId", GetType(Int32)) With {.DefaultValue = 0})
-            .Add(New Data.DataColumn(DISPLAY_FIELDNAME, GetType(String)) With {.DefaultValue = ""})
-            .Add(New Data.DataColumn("DeletedDate", GetType(DateTime)) With {.DefaultValue = Constants.EmptyDateValue})
-            .Add(New Data.DataColumn("CreatedDateTime", GetType(DateTime)))
-            .Add(New Data.DataColumn("ConcurTimeStamp", GetType(Byte())) With {.DefaultValue = Nothing})
+            .Add(New Global.System.Data.DataColumn("CustomFileFormatMappingSortTypeId", GetType(Int32)) With {.DefaultValue = 0})
+            .Add(New Global.System.Data.DataColumn(DISPLAY_FIELDNAME, GetType(String)) With {.DefaultValue = ""})
+            .Add(New Global.System.Data.DataColumn("DeletedDate", GetType(DateTime)) With {.DefaultValue = Constants.EmptyDateValue})
+            .Add(New Global.System.Data.DataColumn("CreatedDateTime", GetType(DateTime)))
+            .Add(New Global.System.Data.DataColumn("ConcurTimeStamp", GetType(Byte())) With {.DefaultValue = Nothing})
 
         End With
 

@@ -558,7 +558,7 @@ Public Class CustomFileFormatType
         End Select
 
     End Function
-    Public Overrides Function SaveCheckedListData(datObject As IDataObject, parentObjectTypeName As String, parentId As Object, checkedValues() As Object, unCheckedValues() As Object, optionalArgument As Object) As IMethodResult
+    Public Overrides Function SaveCheckedListData(datObject As Torvovia.Interfaces.IDataObject, parentObjectTypeName As String, parentId As Object, checkedValues() As Object, unCheckedValues() As Object, optionalArgument As Object) As IMethodResult
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WINDOWS, ISystemArguments.ClientTypeIndex.WEB
                 Dim MyBaseMethodResult As New MethodResult

@@ -122,20 +122,6 @@ Partial Public Class Customer
   Partial Public Class FilterArguments
     Inherits Torvovia.Core.BaseFilterArguments
 
-    ''' <summary>
-    ''' PhoneNumber is write-only, unlike the other filters below. Omitting the operator gives "=",
-    ''' so a plain assignment filters on equality; any other operator string is passed to SetFilter
-    ''' unchanged.
-    ''' </summary>
-    Public WriteOnly Property PhoneNumber(Optional ByVal arithOperator As String = "=") As String
-      Set(ByVal value As String)
-        ' This filter uses the FieldNames constant. The filters below spell the column name as a
-        ' literal, which must stay equal to the matching FieldNames value, or the filter names a
-        ' different column.
-        SetFilter(TABLE_NAME, FieldNames.PhoneNumber, DbType.AnsiString, value, arithOperator)
-      End Set
-    End Property
-
     Public Property Email(Optional ByVal arithOperator As String = "=") As String
       Get
         Return GetFilterValue(Of String)(TABLE_NAME, "Email", "")

@@ -207,11 +207,11 @@ Partial Public Class Customer
   ''' CDate(Nothing) is Date.MinValue (1 January 0001 at midnight). A getter returning that value
   ''' does not show whether a DeletedDate filter was set.
   ''' </summary>
-  Public Property DeletedDate(Optional ByVal arithOperator As String = "=") As [Date]
+  Public Property DeletedDate(Optional ByVal arithOperator As String = "=") As Date
    Get
-    Return GetFilterValue(Of [Date])(TABLE_NAME, "DeletedDate", CDate(Nothing))
+    Return GetFilterValue(Of Date)(TABLE_NAME, "DeletedDate", CDate(Nothing))
    End Get
-   Set(ByVal Value As [Date])
+   Set(ByVal Value As Date)
     ' This sets a single comparison on DeletedDate. Use DeletedDateRangeSet to bound the column
     ' on both sides.
     SetFilter(TABLE_NAME, "DeletedDate", DbType.DateTime, Value, arithOperator)
@@ -236,11 +236,11 @@ Partial Public Class Customer
   ''' Same default as DeletedDate: Date.MinValue comes back when nothing is stored under
   ''' CreatedDateTime.
   ''' </summary>
-  Public Property CreatedDateTime(Optional ByVal arithOperator As String = "=") As [Date]
+  Public Property CreatedDateTime(Optional ByVal arithOperator As String = "=") As Date
    Get
-    Return GetFilterValue(Of [Date])(TABLE_NAME, "CreatedDateTime", CDate(Nothing))
+    Return GetFilterValue(Of Date)(TABLE_NAME, "CreatedDateTime", CDate(Nothing))
    End Get
-   Set(ByVal Value As [Date])
+   Set(ByVal Value As Date)
     SetFilter(TABLE_NAME, "CreatedDateTime", DbType.DateTime, Value, arithOperator)
    End Set
   End Property

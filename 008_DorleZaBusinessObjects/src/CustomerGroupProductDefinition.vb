@@ -1,8 +1,8 @@
 Imports System.Data.Common
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
-Imports Torvovia.Interfaces.ISystemArguments
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
+Imports ClientTypeIndex = Torvovia.Interfaces.ISystemArguments.ClientTypeIndex
 Imports DorleZa.Interfaces
 Imports System.ComponentModel
 Imports System.ComponentModel.DataAnnotations

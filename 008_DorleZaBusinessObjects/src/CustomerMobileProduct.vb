@@ -1,6 +1,6 @@
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 Imports System.ComponentModel
 Imports System.Data.Common
 Imports System.Reflection
@@ -403,10 +403,10 @@ Public Class CustomerMobileProduct
             zalbeRexAction = IObjectEvents.zalbeRexAction.Edit
         End If
 
-        ' Web and Windows clients hand the whole save to DalvaVanProvider, so the validation,
+        ' Web and WCF clients hand the whole save to DalvaVanProvider, so the validation,
         ' concurrency and audit steps below only run for other client types.
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Dim r1 As New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveRecordData(Me, r1.ErrorMessage) Then
                     If broadCastEvents Then
@@ -485,7 +485,7 @@ Public Class CustomerMobileProduct
         Dim objFilterArgs As FilterArguments
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Dim r1 As New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, r1.ErrorMessage) Then
                     r1.Result = MethodResultStatus.Success
@@ -689,10 +689,10 @@ Public Class CustomerMobileProduct
             Return New MethodResult(MethodResultStatus.Failed, "Unable to delete " & Me.ClassNameAsWords & " & record where CustomerMobileProductId has not been specified.")
         End If
 
-        ' Web and Windows clients delegate deletion to DalvaVanProvider and pass EnforceDelete
+        ' Web and WCF clients delegate deletion to DalvaVanProvider and pass EnforceDelete
         ' along.
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Dim r1 As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, r1.ErrorMessage) Then
                     If broadCastEvents Then
@@ -766,7 +766,7 @@ Public Class CustomerMobileProduct
         Dim result As New MethodResult(MethodResultStatus.Failed)
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, result.ErrorMessage, result.WarningMessage, ignoreWarnings) Then
                     result.Result = MethodResultStatus.Success
                 Else
@@ -933,9 +933,9 @@ Public Class CustomerMobileProduct
         Dim sSql, sOrderBy, sWhereAdditional As String
         Select Case mSysArgs.ClientType
 
-            ' Web and Windows clients get the list from DalvaVanProvider. The SQL below serves
+            ' Web and WCF clients get the list from DalvaVanProvider. The SQL below serves
             ' other client types only.
-            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
 
             Case Else
@@ -1041,7 +1041,7 @@ Public Class CustomerMobileProduct
     Public Overrides Function FetchDataSet(ByVal fetchName As String, ByVal filterArgs As IFilterArguments) As DataSet
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
             Case Else
                 ' No fetch names are defined for the direct path, so every call from other client
@@ -1057,7 +1057,7 @@ Public Class CustomerMobileProduct
     Public Overrides Function PerformGenericOperation(ByVal methodName As String, ByVal szData As String, ByRef errmsg As String) As Boolean
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
             Case Else
                 ' No method names are defined for the direct path, so this always returns False
@@ -1074,7 +1074,7 @@ Public Class CustomerMobileProduct
     Public Overrides Function PerformGenericOperation(ByVal fetchName As String, ByVal dsData As DataSet, ByRef errMsg As String) As Boolean
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
             Case Else
                 Select Case fetchName

@@ -351,7 +351,7 @@ Public Class CustomerPlanLineIso
         ' CType(Nothing, Integer) is 0, so both Nothing and 0 fail here without a database
         ' query.
         If CType(value, Integer) = 0 Then
-            Return New MethodResult(MethodResult.MethodResultStatus.Failed, "Unable to open record where Id has not been specified.")
+            Return New MethodResult(IMethodResult.MethodResultStatus.Failed, "Unable to open record where Id has not been specified.")
         End If
         ft = New FilterArguments
         With CType(ft, FilterArguments)
@@ -415,7 +415,7 @@ Public Class CustomerPlanLineIso
                 ' when nothing has changed. An unchanged valid record returns Success without
                 ' touching the database.
                 If Not Me.HasChanges Then
-                    Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                    Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 End If
 
                 '* Save record
@@ -519,7 +519,7 @@ Public Class CustomerPlanLineIso
                 End With
 
 
-                Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         End Select
     End Function
 
@@ -738,7 +738,7 @@ Public Class CustomerPlanLineIso
                         Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
 
-                    Return New MethodResult(MethodResult.MethodResultStatus.Success) '* Delete record
+                    Return New MethodResult(IMethodResult.MethodResultStatus.Success) '* Delete record
 
 
                 Catch ex As Exception
@@ -784,7 +784,7 @@ Public Class CustomerPlanLineIso
                 ' When warnings are ignored, the WarningMessage check below is skipped
                 ' entirely.
                 If ignoreWarnings Then
-                    Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                    Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 End If
 
                 '* if we are here then the record can be deleted
@@ -792,7 +792,7 @@ Public Class CustomerPlanLineIso
                     Return mr
                 End If
 
-                mr.Result = MethodResult.MethodResultStatus.Success
+                mr.Result = IMethodResult.MethodResultStatus.Success
                 Return mr
         End Select
     End Function
@@ -816,7 +816,7 @@ Public Class CustomerPlanLineIso
 
     Protected Overloads Overrides Function DeleteChildren(ByVal value As Object, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As IMethodResult
         Try
-            Return New MethodResult(MethodResult.MethodResultStatus.Success)
+            Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
             Return New MethodResult("Error deleting child records for " + CustomerPlanLineIso.ClassNameToText, ex)
         End Try

@@ -262,7 +262,7 @@ Public Class CustomerPricingImportFormat
     ''' Gets or sets the value in the CustomerPricingImportFormatCode property.
     ''' </summary>
     <DisplayName("Code")> _
-    <RadPropertyKeyAttribute(TABLE_NAME, "CustomerPricingImportFormatCode")> _
+    <RadPropertyKey(TABLE_NAME, "CustomerPricingImportFormatCode")> _
     <System.ComponentModel.DataAnnotations.StringLengthAttribute(50)> _
     <Required(ErrorMessage:="Code is required")> _
     Public Property CustomerPricingImportFormatCode() As String
@@ -280,7 +280,7 @@ Public Class CustomerPricingImportFormat
     ''' Gets or sets the value in the CustomerPricingImportFormatDescription property.
     ''' </summary>
     <DisplayName("Description")> _
-    <RadPropertyKeyAttribute(TABLE_NAME, "CustomerPricingImportFormatDescription")> _
+    <RadPropertyKey(TABLE_NAME, "CustomerPricingImportFormatDescription")> _
     <System.ComponentModel.DataAnnotations.StringLengthAttribute(50)> _
     <Required(ErrorMessage:="Description is required")> _
     Public Property CustomerPricingImportFormatDescription() As String
@@ -296,7 +296,7 @@ Public Class CustomerPricingImportFormat
     ''' Gets or sets the value in the DeletedDate property.
     ''' </summary>
     <DisplayName("Deleted Date")> _
-    <RadPropertyKeyAttribute(TABLE_NAME, "DeletedDate")> _
+    <RadPropertyKey(TABLE_NAME, "DeletedDate")> _
     <DisplayFormat(DataFormatString:="{0:dd/MM/yy}")> _
     Public Property DeletedDate() As Date
         Get
@@ -315,7 +315,7 @@ Public Class CustomerPricingImportFormat
     ''' Gets the value in the CreatedDateTime property.
     ''' </summary>
     <DisplayName("Created Date Time")> _
-    <RadPropertyKeyAttribute(TABLE_NAME, "CreatedDateTime")> _
+    <RadPropertyKey(TABLE_NAME, "CreatedDateTime")> _
     <DisplayFormat(DataFormatString:="{0:dd/MM/yy}")> _
     Public ReadOnly Property CreatedDateTime() As Date
         Get
@@ -329,7 +329,7 @@ Public Class CustomerPricingImportFormat
     ''' Gets or sets the value in the ConcurTimeStamp property.
     ''' </summary>
     <DisplayName("Concur Time Stamp")> _
-    <RadPropertyKeyAttribute(TABLE_NAME, "ConcurTimeStamp")> _
+    <RadPropertyKey(TABLE_NAME, "ConcurTimeStamp")> _
     <System.ComponentModel.DataAnnotations.UIHint("HiddenInput")> _
     Public Overrides Property ConcurTimeStamp() As Byte()
         Get

@@ -6,7 +6,7 @@ Imports System.ComponentModel.DataAnnotations
 Imports System.Text
 Imports System.Data.Common
 Imports <xmlns:ns="CustomerProductPricing.xsd">
-Imports Torvovia.Interfaces.ISystemArguments
+Imports ClientTypeIndex = Torvovia.Interfaces.ISystemArguments.ClientTypeIndex
 Imports System.Runtime.Serialization
 
 

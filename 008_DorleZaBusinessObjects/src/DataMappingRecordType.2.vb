@@ -5,6 +5,4 @@ Imports Torvovia.Core.Helpers
 ''' <summary> A data mapping record type. </summary>
 Partial Public Class DataMappingRecordType
 
-    Inherits BaseDataMappingRecordType
-
 End Class

@@ -135,8 +135,8 @@ Public Class vw_PackrunSummaryData
         ''' PackrunId("&gt;=") = 100 passes "&gt;=" as the operator and 100 as the value.
         ''' </summary>
         <DisplayName("False")>
-        <RadPropertyKeyAttribute(vw_PackrunSummaryData.TABLE_NAME, vw_PackrunSummaryData.FieldNames.PackrunId)>
-        Default Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Int32
+        <RadPropertyKey(vw_PackrunSummaryData.TABLE_NAME, vw_PackrunSummaryData.FieldNames.PackrunId)>
+        Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 Return GetFilterValue(Of Int32)(vw_PackrunSummaryData.TABLE_NAME, vw_PackrunSummaryData.FieldNames.PackrunId, 0)
             End Get
@@ -159,7 +159,7 @@ Public Class vw_PackrunSummaryData
 #Region " Quantity "
 
         <DisplayName("False")>
-        <RadPropertyKeyAttribute(vw_PackrunSummaryData.TABLE_NAME, vw_PackrunSummaryData.FieldNames.Quantity)>
+        <RadPropertyKey(vw_PackrunSummaryData.TABLE_NAME, vw_PackrunSummaryData.FieldNames.Quantity)>
         Public Property Quantity(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 Return GetFilterValue(Of Int32)(vw_PackrunSummaryData.TABLE_NAME, vw_PackrunSummaryData.FieldNames.Quantity, 0)
@@ -174,7 +174,7 @@ Public Class vw_PackrunSummaryData
 #Region " Weight "
 
         <DisplayName("False")>
-        <RadPropertyKeyAttribute(vw_PackrunSummaryData.TABLE_NAME, vw_PackrunSummaryData.FieldNames.Weight)>
+        <RadPropertyKey(vw_PackrunSummaryData.TABLE_NAME, vw_PackrunSummaryData.FieldNames.Weight)>
         Public Property Weight(Optional ByVal arithOperator As String = "=") As Decimal
             Get
                 Return GetFilterValue(Of Decimal)(vw_PackrunSummaryData.TABLE_NAME, vw_PackrunSummaryData.FieldNames.Weight, 0)
@@ -193,7 +193,7 @@ Public Class vw_PackrunSummaryData
         ''' "TCEs".
         ''' </summary>
         <DisplayName("False")>
-        <RadPropertyKeyAttribute(vw_PackrunSummaryData.TABLE_NAME, vw_PackrunSummaryData.FieldNames.TcEs)>
+        <RadPropertyKey(vw_PackrunSummaryData.TABLE_NAME, vw_PackrunSummaryData.FieldNames.TcEs)>
         Public Property TcEs(Optional ByVal arithOperator As String = "=") As Decimal
             Get
                 Return GetFilterValue(Of Decimal)(vw_PackrunSummaryData.TABLE_NAME, vw_PackrunSummaryData.FieldNames.TcEs, 0)
@@ -208,7 +208,7 @@ Public Class vw_PackrunSummaryData
 #Region " ProductId "
 
         <DisplayName("False")>
-        <RadPropertyKeyAttribute(vw_PackrunSummaryData.TABLE_NAME, vw_PackrunSummaryData.FieldNames.ProductId)>
+        <RadPropertyKey(vw_PackrunSummaryData.TABLE_NAME, vw_PackrunSummaryData.FieldNames.ProductId)>
         Public Property ProductId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 Return GetFilterValue(Of Int32)(vw_PackrunSummaryData.TABLE_NAME, vw_PackrunSummaryData.FieldNames.ProductId, 0)
@@ -232,7 +232,7 @@ Public Class vw_PackrunSummaryData
         ''' both select statements.
         ''' </summary>
         <DisplayName("False")>
-        <RadPropertyKeyAttribute(vw_PackrunSummaryData.TABLE_NAME, vw_PackrunSummaryData.FieldNames.PalletId)>
+        <RadPropertyKey(vw_PackrunSummaryData.TABLE_NAME, vw_PackrunSummaryData.FieldNames.PalletId)>
         Public Property PalletId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 Return GetFilterValue(Of Int32)(vw_PackrunSummaryData.TABLE_NAME, vw_PackrunSummaryData.FieldNames.PalletId, 0)
@@ -417,8 +417,8 @@ Public Class vw_PackrunTippedPallets
         ''' PackrunId is the Default property of this filter class.
         ''' </summary>
         <DisplayName("False")>
-        <RadPropertyKeyAttribute(vw_PackrunTippedPallets.TABLE_NAME, vw_PackrunTippedPallets.FieldNames.PackrunId)>
-        Default Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Int32
+        <RadPropertyKey(vw_PackrunTippedPallets.TABLE_NAME, vw_PackrunTippedPallets.FieldNames.PackrunId)>
+        Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 Return GetFilterValue(Of Int32)(vw_PackrunTippedPallets.TABLE_NAME, vw_PackrunTippedPallets.FieldNames.PackrunId, 0)
             End Get
@@ -440,7 +440,7 @@ Public Class vw_PackrunTippedPallets
 #Region " PalletId "
 
         <DisplayName("False")>
-        <RadPropertyKeyAttribute(vw_PackrunTippedPallets.TABLE_NAME, vw_PackrunTippedPallets.FieldNames.PalletId)>
+        <RadPropertyKey(vw_PackrunTippedPallets.TABLE_NAME, vw_PackrunTippedPallets.FieldNames.PalletId)>
         Public Property PalletId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 Return GetFilterValue(Of Int32)(vw_PackrunTippedPallets.TABLE_NAME, vw_PackrunTippedPallets.FieldNames.PalletId, 0)
@@ -464,7 +464,7 @@ Public Class vw_PackrunTippedPallets
         ''' Int32 filter.
         ''' </summary>
         <DisplayName("False")>
-        <RadPropertyKeyAttribute(vw_PackrunTippedPallets.TABLE_NAME, vw_PackrunTippedPallets.FieldNames.PalletNumber)>
+        <RadPropertyKey(vw_PackrunTippedPallets.TABLE_NAME, vw_PackrunTippedPallets.FieldNames.PalletNumber)>
         Public Property PalletNumber(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(vw_PackrunTippedPallets.TABLE_NAME, vw_PackrunTippedPallets.FieldNames.PalletNumber, "")
@@ -479,7 +479,7 @@ Public Class vw_PackrunTippedPallets
 #Region " InwardsReceiptId "
 
         <DisplayName("False")>
-        <RadPropertyKeyAttribute(vw_PackrunTippedPallets.TABLE_NAME, vw_PackrunTippedPallets.FieldNames.InwardsReceiptId)>
+        <RadPropertyKey(vw_PackrunTippedPallets.TABLE_NAME, vw_PackrunTippedPallets.FieldNames.InwardsReceiptId)>
         Public Property InwardsReceiptId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 Return GetFilterValue(Of Int32)(vw_PackrunTippedPallets.TABLE_NAME, vw_PackrunTippedPallets.FieldNames.InwardsReceiptId, 0)
@@ -499,7 +499,7 @@ Public Class vw_PackrunTippedPallets
 #Region " PurchaseOrderId "
 
         <DisplayName("False")>
-        <RadPropertyKeyAttribute(vw_PackrunTippedPallets.TABLE_NAME, vw_PackrunTippedPallets.FieldNames.PurchaseOrderId)>
+        <RadPropertyKey(vw_PackrunTippedPallets.TABLE_NAME, vw_PackrunTippedPallets.FieldNames.PurchaseOrderId)>
         Public Property PurchaseOrderId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 Return GetFilterValue(Of Int32)(vw_PackrunTippedPallets.TABLE_NAME, vw_PackrunTippedPallets.FieldNames.PurchaseOrderId, 0)
@@ -519,7 +519,7 @@ Public Class vw_PackrunTippedPallets
 #Region " ProductCode "
 
         <DisplayName("False")>
-        <RadPropertyKeyAttribute(vw_PackrunTippedPallets.TABLE_NAME, vw_PackrunTippedPallets.FieldNames.ProductCode)>
+        <RadPropertyKey(vw_PackrunTippedPallets.TABLE_NAME, vw_PackrunTippedPallets.FieldNames.ProductCode)>
         Public Property ProductCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(vw_PackrunTippedPallets.TABLE_NAME, vw_PackrunTippedPallets.FieldNames.ProductCode, "")
@@ -537,7 +537,7 @@ Public Class vw_PackrunTippedPallets
         ''' The Price filter value is sent as DbType.Decimal.
         ''' </summary>
         <DisplayName("False")>
-        <RadPropertyKeyAttribute(vw_PackrunTippedPallets.TABLE_NAME, vw_PackrunTippedPallets.FieldNames.Price)>
+        <RadPropertyKey(vw_PackrunTippedPallets.TABLE_NAME, vw_PackrunTippedPallets.FieldNames.Price)>
         Public Property Price(Optional ByVal arithOperator As String = "=") As Decimal
             Get
                 Return GetFilterValue(Of Decimal)(vw_PackrunTippedPallets.TABLE_NAME, vw_PackrunTippedPallets.FieldNames.Price, 0)
@@ -695,8 +695,8 @@ Public Class vw_PalletAvailableMarkets
         ''' PalletId, not MarketId, is the Default property in this filter class.
         ''' </summary>
         <DisplayName("False")>
-        <RadPropertyKeyAttribute(vw_PalletAvailableMarkets.TABLE_NAME, vw_PalletAvailableMarkets.FieldNames.PalletId)>
-        Default Public Property PalletId(Optional ByVal arithOperator As String = "=") As Int32
+        <RadPropertyKey(vw_PalletAvailableMarkets.TABLE_NAME, vw_PalletAvailableMarkets.FieldNames.PalletId)>
+        Public Property PalletId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 Return GetFilterValue(Of Int32)(vw_PalletAvailableMarkets.TABLE_NAME, vw_PalletAvailableMarkets.FieldNames.PalletId, 0)
             End Get
@@ -715,7 +715,7 @@ Public Class vw_PalletAvailableMarkets
 #Region " MarketId "
 
         <DisplayName("False")>
-        <RadPropertyKeyAttribute(vw_PalletAvailableMarkets.TABLE_NAME, vw_PalletAvailableMarkets.FieldNames.MarketId)>
+        <RadPropertyKey(vw_PalletAvailableMarkets.TABLE_NAME, vw_PalletAvailableMarkets.FieldNames.MarketId)>
         Public Property MarketId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 Return GetFilterValue(Of Int32)(vw_PalletAvailableMarkets.TABLE_NAME, vw_PalletAvailableMarkets.FieldNames.MarketId, 0)
@@ -738,7 +738,7 @@ Public Class vw_PalletAvailableMarkets
 #Region " MarketCode "
 
         <DisplayName("False")>
-        <RadPropertyKeyAttribute(vw_PalletAvailableMarkets.TABLE_NAME, vw_PalletAvailableMarkets.FieldNames.MarketCode)>
+        <RadPropertyKey(vw_PalletAvailableMarkets.TABLE_NAME, vw_PalletAvailableMarkets.FieldNames.MarketCode)>
         Public Property MarketCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(vw_PalletAvailableMarkets.TABLE_NAME, vw_PalletAvailableMarkets.FieldNames.MarketCode, "")
@@ -753,7 +753,7 @@ Public Class vw_PalletAvailableMarkets
 #Region " MarketDescription "
 
         <DisplayName("False")>
-        <RadPropertyKeyAttribute(vw_PalletAvailableMarkets.TABLE_NAME, vw_PalletAvailableMarkets.FieldNames.MarketDescription)>
+        <RadPropertyKey(vw_PalletAvailableMarkets.TABLE_NAME, vw_PalletAvailableMarkets.FieldNames.MarketDescription)>
         Public Property MarketDescription(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(vw_PalletAvailableMarkets.TABLE_NAME, vw_PalletAvailableMarkets.FieldNames.MarketDescription, "")

@@ -159,7 +159,7 @@ Public Class DateType
         End Set
     End Property
 
-    <DisplayName("Description"), RadPropertyKeyAttribute("[dbo].[DateType]", "DateTypeDescription"),
+    <DisplayName("Description"), RadPropertyKey("[dbo].[DateType]", "DateTypeDescription"),
     StringLength(50), Required(ErrorMessage:="Description is required")>
     Public Property DateTypeDescription() As String
         Get
@@ -176,7 +176,7 @@ Public Class DateType
         End Set
     End Property
 
-    <DisplayName("Deleted Date"), RadPropertyKeyAttribute("[dbo].[DateType]", "DeletedDate"), DisplayFormat(DataFormatString:="{0:dd/MM/yy}")>
+    <DisplayName("Deleted Date"), RadPropertyKey("[dbo].[DateType]", "DeletedDate"), DisplayFormat(DataFormatString:="{0:dd/MM/yy}")>
     Public Property DeletedDate() As DateTime
         Get
             ' CDate throws on DBNull. AddNew and the column default both fill this with
@@ -195,7 +195,7 @@ Public Class DateType
         End Set
     End Property
 
-    <DisplayName("Created Date Time"), RadPropertyKeyAttribute("[dbo].[DateType]", "CreatedDateTime"), DisplayFormat(DataFormatString:="{0:dd/MM/yy}")>
+    <DisplayName("Created Date Time"), RadPropertyKey("[dbo].[DateType]", "CreatedDateTime"), DisplayFormat(DataFormatString:="{0:dd/MM/yy}")>
     Public ReadOnly Property CreatedDateTime() As DateTime
         Get
             ' A null creation time comes back as DateTime.MinValue rather than throwing.
@@ -209,7 +209,7 @@ Public Class DateType
     End Property
 
 
-    <DisplayName("Concur Time Stamp"), RadPropertyKeyAttribute("[dbo].[DateType]", "ConcurTimeStamp"), UIHint("HiddenInput")>
+    <DisplayName("Concur Time Stamp"), RadPropertyKey("[dbo].[DateType]", "ConcurTimeStamp"), UIHint("HiddenInput")>
     Public Overrides Property ConcurTimeStamp() As Byte()
         Get
             ' Null until the first save returns the server's stamp.

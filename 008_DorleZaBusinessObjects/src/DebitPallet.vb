@@ -175,7 +175,7 @@ Const LIST_SQL_ORDER_BY As String = " ORDER BY DebitNoteId"
                 Next
                 ExecuteNonQuery(mSysArgs, mDbTransaction, command)
             End Using
-            Return New MethodResult(BaseBusinessClass.MethodResultStatus.Success)
+            Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
             Return New MethodResult(ex)
         End Try
@@ -296,7 +296,7 @@ Const LIST_SQL_ORDER_BY As String = " ORDER BY DebitNoteId"
                         .AddNew()
                     Else
                         Dim mResult As IMethodResult = .OpenRecord(DebitNoteId)
-                        If Not mResult.Result = BaseBusinessClass.MethodResultStatus.Success Then
+                        If Not mResult.Result = IMethodResult.MethodResultStatus.Success Then
                             ' The cache is dropped before throwing, so the next access makes a
                             ' fresh object and tries again.
                             _debitNote = Nothing
@@ -335,7 +335,7 @@ Const LIST_SQL_ORDER_BY As String = " ORDER BY DebitNoteId"
                         .AddNew()
                     Else
                         Dim mResult As IMethodResult = .OpenRecord(PalletId)
-                        If Not mResult.Result = BaseBusinessClass.MethodResultStatus.Success Then
+                        If Not mResult.Result = IMethodResult.MethodResultStatus.Success Then
                             _pallet = Nothing
                             Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & mResult.ErrorMessage)
                         End If
@@ -473,7 +473,7 @@ Const LIST_SQL_ORDER_BY As String = " ORDER BY DebitNoteId"
     ' CInt turns Nothing into 0, so a missing id is rejected here. A non-numeric string throws
     ' InvalidCastException instead.
     If CInt(value) = 0 Then
-      Return New MethodResult(BaseBusinessClass.MethodResultStatus.RecordDeleteError, "Unable to open record where Id has not been specified.")
+      Return New MethodResult(IMethodResult.MethodResultStatus.RecordDeleteError, "Unable to open record where Id has not been specified.")
     Else
 
       Dim args As New FilterArguments()
@@ -509,9 +509,9 @@ Const LIST_SQL_ORDER_BY As String = " ORDER BY DebitNoteId"
         ' concurrency check below run only for local clients.
         If mSysArgs.DalvaVanProvider.SaveRecordData(Me, myResult.ErrorMessage) Then
           If broadCastEvents Then Broadcast(eventType, ID)
-          myResult.Result = BaseBusinessClass.MethodResultStatus.Success
+          myResult.Result = IMethodResult.MethodResultStatus.Success
         Else
-          myResult.Result = BaseBusinessClass.MethodResultStatus.SaveRecordError
+          myResult.Result = IMethodResult.MethodResultStatus.SaveRecordError
         End If
         returnResult = myResult
       Case Else
@@ -540,7 +540,7 @@ Const LIST_SQL_ORDER_BY As String = " ORDER BY DebitNoteId"
           ' caller to reload before trying again.
           If rowsAffected = 0 Then
             ReOpenRequired = True
-            Return New MethodResult(BaseBusinessClass.MethodResultStatus.RecordConcurrencyError)
+            Return New MethodResult(IMethodResult.MethodResultStatus.RecordConcurrencyError)
 
           End If
 
@@ -557,7 +557,7 @@ Const LIST_SQL_ORDER_BY As String = " ORDER BY DebitNoteId"
           ' Later saves of this object update the row just written through WhereId.
           OldId = ID                        'Persist the Id in case the record is saved again
           mbIsNew = False
-          mResult.Result = BaseBusinessClass.MethodResultStatus.Success
+          mResult.Result = IMethodResult.MethodResultStatus.Success
         Catch e As Exception
           mResult = New MethodResult("Error Saving Debit Pallet", e)
         End Try
@@ -580,9 +580,9 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
       Case ISystemArguments.ClientTypeIndex.RemoteWcfClient, ISystemArguments.ClientTypeIndex.Server
         Dim myResult = New MethodResult
         If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, myResult.ErrorMessage) Then
-          myResult.Result = BaseBusinessClass.MethodResultStatus.Success
+          myResult.Result = IMethodResult.MethodResultStatus.Success
         Else
-          myResult.Result = BaseBusinessClass.MethodResultStatus.SaveRecordError
+          myResult.Result = IMethodResult.MethodResultStatus.SaveRecordError
         End If
         Return myResult
 
@@ -601,7 +601,7 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
               ' Each loop stops at the first failed save or delete and returns that result.
               ' Changes already made in earlier iterations are not undone here.
               Dim mResult = SaveRecord(False)
-              If mResult.Result <> BaseBusinessClass.MethodResultStatus.Success Then
+              If mResult.Result <> IMethodResult.MethodResultStatus.Success Then
                 Return mResult
               End If
             End If
@@ -614,7 +614,7 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
             If RecordExists(args) Then
               EnforceDelete = True
               Dim mResult = DeleteRecordsByFilterArguments(args, False, True)
-              If mResult.Result <> BaseBusinessClass.MethodResultStatus.Success Then
+              If mResult.Result <> IMethodResult.MethodResultStatus.Success Then
                 Return mResult
               End If
             End If
@@ -622,7 +622,7 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
 
         End With
 
-        Return New MethodResult(BaseBusinessClass.MethodResultStatus.Success)
+        Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
     End Select
 
@@ -749,7 +749,7 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
     ' Equals on a boxed value is true only for an Integer 0; a Long 0 or the string "0" does not
     ' match here.
     If value.Equals(0) Then
-      Return New MethodResult(BaseBusinessClass.MethodResultStatus.RecordDeleteError, "Unable to delete " & ClassNameAsWords & " & record where DebitPalletId has not been specified.")
+      Return New MethodResult(IMethodResult.MethodResultStatus.RecordDeleteError, "Unable to delete " & ClassNameAsWords & " & record where DebitPalletId has not been specified.")
     End If
 
     Select Case mSysArgs.ClientType
@@ -757,9 +757,9 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
         Dim myResult As New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myResult.ErrorMessage) Then
           If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete, ID)
-          myResult.Result = BaseBusinessClass.MethodResultStatus.Success
+          myResult.Result = IMethodResult.MethodResultStatus.Success
         Else
-          myResult.Result = BaseBusinessClass.MethodResultStatus.SaveRecordError
+          myResult.Result = IMethodResult.MethodResultStatus.SaveRecordError
         End If
         Return myResult
 
@@ -769,23 +769,23 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
           ' A record whose DeletedDate is already earlier than the server's current date counts as
           ' deleted. Success is returned without another write unless EnforceDelete is set.
           If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
-            Return New MethodResult(BaseBusinessClass.MethodResultStatus.Success)
+            Return New MethodResult(IMethodResult.MethodResultStatus.Success)
           End If
 
-          If Not methodResult.Result = BaseBusinessClass.MethodResultStatus.Success Then
+          If Not methodResult.Result = IMethodResult.MethodResultStatus.Success Then
             Return methodResult
 
           End If
 
           ' Passing True makes DeleteRecordOK ignore warnings, so only errors can stop the delete.
           methodResult = DeleteRecordOK(value, True)
-          If methodResult.Result <> BaseBusinessClass.MethodResultStatus.Success Then
+          If methodResult.Result <> IMethodResult.MethodResultStatus.Success Then
             Return methodResult
 
           End If
 
           methodResult = DeleteChildren(CInt(value), broadCastEvents, ignoreWarnings)
-          If methodResult.Result <> BaseBusinessClass.MethodResultStatus.Success Then
+          If methodResult.Result <> IMethodResult.MethodResultStatus.Success Then
             Return methodResult
 
           End If
@@ -805,7 +805,7 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
 
           If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete, value)
 
-          Return New MethodResult(BaseBusinessClass.MethodResultStatus.Success)
+          Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch e As Exception
           If TypeOf e Is SqlException Then
             If (CType(e, SqlException).ErrorCode = -2146232060) Then
@@ -819,15 +819,15 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
 
   Public Overrides Function DeleteRecordOK(ByVal value As Object, ByVal ignoreWarnings As Boolean) As IMethodResult
 
-    Dim methodResult As New MethodResult(BaseBusinessClass.MethodResultStatus.RecordDeleteError)
+    Dim methodResult As New MethodResult(IMethodResult.MethodResultStatus.RecordDeleteError)
 
 
     Select Case mSysArgs.ClientType
       Case ISystemArguments.ClientTypeIndex.RemoteWcfClient, ISystemArguments.ClientTypeIndex.Server
         If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, methodResult.ErrorMessage, methodResult.WarningMessage, ignoreWarnings) Then
-          methodResult.Result = BaseBusinessClass.MethodResultStatus.Success
+          methodResult.Result = IMethodResult.MethodResultStatus.Success
         Else
-          methodResult.Result = BaseBusinessClass.MethodResultStatus.RecordDeleteError
+          methodResult.Result = IMethodResult.MethodResultStatus.RecordDeleteError
         End If
         Return methodResult
 
@@ -838,13 +838,13 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
           Return methodResult
 
         ElseIf ignoreWarnings Then
-          Return New MethodResult(BaseBusinessClass.MethodResultStatus.Success)
+          Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         ElseIf Len(methodResult.WarningMessage) > 0 Then
           Return methodResult
 
         Else
-          methodResult.Result = BaseBusinessClass.MethodResultStatus.Success
+          methodResult.Result = IMethodResult.MethodResultStatus.Success
           Return methodResult
 
         End If
@@ -865,7 +865,7 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
 
   Protected Overrides Function DeleteChildren(ByVal value As Object, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As IMethodResult
     Try
-      Return New MethodResult(BaseBusinessClass.MethodResultStatus.Success)
+      Return New MethodResult(IMethodResult.MethodResultStatus.Success)
     Catch e As Exception
       Return New MethodResult("Error deleting child records for Debit Pallet", e)
     End Try
@@ -904,7 +904,7 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
     Dim OBJ As New DebitPallet(mSysArgs, mDbTransaction)
     Dim methodresult As IMethodResult = OBJ.OpenRecord(value)
 
-    If Not methodresult.Result = BaseBusinessClass.MethodResultStatus.Success Then Throw New InvalidOperationException(methodresult.ErrorMessage)
+    If Not methodresult.Result = IMethodResult.MethodResultStatus.Success Then Throw New InvalidOperationException(methodresult.ErrorMessage)
 
     ' Child records receive a time one minute before the parent's deleted date. For example, a
     ' record deleted at 10:30 passes 10:29.
@@ -912,7 +912,7 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
     OBJ.DeletedDate = EmptyDateValue
 
     methodresult = OBJ.SaveRecord()
-    If Not methodresult.Result = BaseBusinessClass.MethodResultStatus.Success Then Throw New InvalidOperationException(methodresult.ErrorMessage)
+    If Not methodresult.Result = IMethodResult.MethodResultStatus.Success Then Throw New InvalidOperationException(methodresult.ErrorMessage)
 
     ReActivateChildRecords(value, originalDeletedDate)
 

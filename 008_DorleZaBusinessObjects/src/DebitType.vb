@@ -7,7 +7,7 @@ Imports DorleZa.Interfaces
 Imports Microsoft.Practices.EnterpriseLibrary.Data
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 Imports System.Data
 Imports System.Data.Common
 Imports System.ComponentModel

@@ -7,8 +7,7 @@ Imports Z.BulkOperations
 Imports Microsoft.Practices.EnterpriseLibrary.Data
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IObjectEvents
-Imports Torvovia.Interfaces.IDataObject
+Imports zalbeRexAction = Torvovia.Interfaces.IObjectEvents.zalbeRexAction
 Imports DorleZa.Interfaces
 Imports System.Runtime.Serialization
 
@@ -41,7 +40,7 @@ Public Class Debtor
 #Region "Base Functions and Properties"
 #Region "GetFieldRecord"
 
-    Public Overrides Function CreateInstanceOfFilterArguments() As Interfaces.IFilterArguments
+    Public Overrides Function CreateInstanceOfFilterArguments() As Torvovia.Interfaces.IFilterArguments
         Return New Debtor.FilterArguments
     End Function
 
@@ -322,7 +321,7 @@ Public Class Debtor
     End Sub
 #End Region
 #Region "RecordExists"
-    Public Overrides Function RecordExists(filterArgs As Interfaces.IFilterArguments) As Boolean
+    Public Overrides Function RecordExists(filterArgs As Torvovia.Interfaces.IFilterArguments) As Boolean
         Return MyBase.RecordExists(filterArgs)
     End Function
 
@@ -381,7 +380,7 @@ Public Class Debtor
         End If
     End Function
 
-    Public Overrides Function OpenRecordByFilterArguments(filterArgs As Interfaces.IFilterArguments) As Interfaces.IMethodResult
+    Public Overrides Function OpenRecordByFilterArguments(filterArgs As Torvovia.Interfaces.IFilterArguments) As Torvovia.Interfaces.IMethodResult
         Return MyBase.OpenRecordByFilterArguments(filterArgs)
     End Function
 
@@ -943,7 +942,7 @@ Public Class Debtor
     Public Function Debtors() As IQueryable(Of Debtor)
         Return Debtors(New Debtor.FilterArguments)
     End Function
-    Private Function Debtors(ByVal filterArgs As Interfaces.IFilterArguments) As IQueryable(Of Debtor)
+    Private Function Debtors(ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As IQueryable(Of Debtor)
         Dim objs As New List(Of Debtor)
         Dim table As DataTable
         Dim obj As Debtor
@@ -978,7 +977,7 @@ Public Class Debtor
     End Function
 #End Region
 
-    Public Overrides Function ListAsDataTable(filterArgs As Interfaces.IFilterArguments) As DataTable
+    Public Overrides Function ListAsDataTable(filterArgs As Torvovia.Interfaces.IFilterArguments) As DataTable
         Dim sqlSelect As String
         Dim sqlSelectOrderBy As String
         Dim groupBy As String
@@ -1022,7 +1021,7 @@ Public Class Debtor
         Return FetchListForComboControl(New Debtor.FilterArguments)
     End Function
 
-    Public Overrides Function FetchListForComboControl(filterArgs As Interfaces.IFilterArguments) As DataTable
+    Public Overrides Function FetchListForComboControl(filterArgs As Torvovia.Interfaces.IFilterArguments) As DataTable
         Dim sqlSelect As String
         Dim sqlSelectOrderBy As String
         Dim groupBy As String
@@ -1055,12 +1054,12 @@ Public Class Debtor
     End Function
 
 #Region "FetchList Functions"
-    Public Overrides Function FetchList(filterArgs As Interfaces.IFilterArguments) As Object
+    Public Overrides Function FetchList(filterArgs As Torvovia.Interfaces.IFilterArguments) As Object
         Dim orderBySql As String = String.Empty
         Return FetchList(filterArgs, orderBySql)
     End Function
 
-    Public Overrides Function FetchList(filterArgs As Interfaces.IFilterArguments, orderBySql As String) As Object
+    Public Overrides Function FetchList(filterArgs As Torvovia.Interfaces.IFilterArguments, orderBySql As String) As Object
         ' A missing filter becomes a new FilterArguments, which brings in the default
         ' DeletedDate parameter.
         If filterArgs Is Nothing Then filterArgs = New Debtor.FilterArguments
@@ -1159,7 +1158,7 @@ Public Class Debtor
         Return ListAsDebtors(Nothing)
     End Function
 
-    Private Function ListAsDebtors(ByVal filterArgs As Interfaces.IFilterArguments) As List(Of Debtor)
+    Private Function ListAsDebtors(ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As List(Of Debtor)
         Dim objs As New List(Of Debtor)
         Dim table As DataTable
         Dim obj As Debtor

@@ -438,9 +438,9 @@ Public Class EdiExportFormat
 
 		Select Case mSysArgs.ClientType
 
-			' For Windows and Web clients, DalvaVanProvider does the saving and validating.
+			' For WCF and Web clients, DalvaVanProvider does the saving and validating.
 			' Only the broadcast after a successful save happens locally.
-			Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+			Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
 				'----------------
 				'Client/Server
 				'----------------
@@ -561,7 +561,7 @@ Public Class EdiExportFormat
 
 		Select Case mSysArgs.ClientType
 
-			Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+			Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
 				'----------------
 				'Client/Server
 				'----------------
@@ -799,7 +799,7 @@ Public Class EdiExportFormat
 
 		Select Case mSysArgs.ClientType
 
-			Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+			Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
 				'----------------
 				'Client/Server
 				'----------------
@@ -888,7 +888,7 @@ Public Class EdiExportFormat
 
 		Select Case mSysArgs.ClientType
 
-			Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+			Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
 				'----------------
 				'Client/Server
 				'----------------
@@ -1094,7 +1094,7 @@ Public Class EdiExportFormat
 
 		Select Case mSysArgs.ClientType
 
-			Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+			Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
 				'----------------
 				'Client/Server
 				'----------------
@@ -1242,7 +1242,7 @@ Public Class EdiExportFormat
 	Public Overrides Function FetchDataSet(fetchName As String, filterArgs As IFilterArguments) As DataSet
 
 		Select Case mSysArgs.ClientType
-			Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+			Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
 				'----------------
 				'Client/Server
 				'----------------
@@ -1268,7 +1268,7 @@ Public Class EdiExportFormat
 
 		Select Case mSysArgs.ClientType
 
-			Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+			Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
 				'----------------
 				'Client/Server
 				'----------------
@@ -1295,7 +1295,7 @@ Public Class EdiExportFormat
 		'This can be done by adding these as datatables within a dataset structure.
 		Select Case mSysArgs.ClientType
 
-			Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+			Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
 				'----------------
 				'Client/Server
 				'----------------

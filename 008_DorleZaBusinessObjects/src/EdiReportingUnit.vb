@@ -1355,14 +1355,14 @@ Public Class EdiReportingUnit
         With mDataTable
             ' A default id of 0 is what the ID, OpenRecord and RecordData checks treat as "no
             ' record yet".
-            .Columns.Add(New Data.DataColumn("EdiReportingUnitId", GetType(Integer)) With {.DefaultValue = 0})
+            .Columns.Add(New Global.System.Data.DataColumn("EdiReportingUnitId", GetType(Integer)) With {.DefaultValue = 0})
             ' The "" default keeps EdiReportingDescription readable as a String on a fresh row.
-            .Columns.Add(New Data.DataColumn(DISPLAY_FIELDNAME, GetType(String)) With {.DefaultValue = ""})
-            .Columns.Add(New Data.DataColumn("DeletedDate", GetType(Date)) With {.DefaultValue = EmptyDateValue})
+            .Columns.Add(New Global.System.Data.DataColumn(DISPLAY_FIELDNAME, GetType(String)) With {.DefaultValue = ""})
+            .Columns.Add(New Global.System.Data.DataColumn("DeletedDate", GetType(Date)) With {.DefaultValue = EmptyDateValue})
             ' CreatedDateTime has no default, so new rows hold DBNull until set; the getter maps
             ' that to Nothing.
-            .Columns.Add(New Data.DataColumn("CreatedDateTime", GetType(Date)))
-            .Columns.Add(New Data.DataColumn("ConcurTimeStamp", GetType(Byte())) With {.DefaultValue = Nothing})
+            .Columns.Add(New Global.System.Data.DataColumn("CreatedDateTime", GetType(Date)))
+            .Columns.Add(New Global.System.Data.DataColumn("ConcurTimeStamp", GetType(Byte())) With {.DefaultValue = Nothing})
 
         End With
 

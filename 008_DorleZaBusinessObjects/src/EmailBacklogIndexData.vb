@@ -1,6 +1,7 @@
 Imports System.ComponentModel
 Imports System.ComponentModel.DataAnnotations
 Imports Torvovia.Core.Helpers
+Imports Torvovia.Core
 
 ''' <summary>
 ''' Holds list filters and paging for queued emails. The query is passed to PaginatedList as given,

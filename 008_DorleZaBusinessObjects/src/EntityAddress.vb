@@ -1101,10 +1101,10 @@ Public Class EntityAddress
         Dim errors As List(Of IValidateRecordResult)
         ' Check if we are extending a windows provider application
         Select Case mSysArgs.ClientType
-            ' Windows and VBStaff clients save through DalvaVanProvider. The local validation,
+            ' WCF and VBStaff clients save through DalvaVanProvider. The local validation,
             ' timestamp check, audit and AcceptChanges below do not run on this path, and events
             ' are broadcast only when the provider reports success.
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.VBStaff
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.VBStaff
                 Dim MethodResult As MethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveRecordData(CType(Me, IDataObject), MethodResult.ErrorMessage) Then
                     If broadCastEvents Then
@@ -1182,12 +1182,12 @@ Public Class EntityAddress
     End Function
 
     ''' <summary>
-    ''' Windows and VBStaff clients hand the whole update to DalvaVanProvider and return its result.
+    ''' WCF and VBStaff clients hand the whole update to DalvaVanProvider and return its result.
     ''' </summary>
     Public Overrides Function SaveCheckedListData(datObject As Torvovia.Interfaces.IDataObject, parentObjectTypeName As String, parentId As Object, checkedValues() As Object, unCheckedValues() As Object, optionalArgument As Object) As Torvovia.Interfaces.IMethodResult
         ' Check if we are extending a windows provider application
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.VBStaff
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.VBStaff
                 Dim MethodResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, MethodResult.ErrorMessage) Then
                     MethodResult.Result = IMethodResult.MethodResultStatus.Success
@@ -1418,10 +1418,10 @@ Public Class EntityAddress
         Else
             ' Check if we are extending a windows provider application
             Select Case mSysArgs.ClientType
-                ' Windows and VBStaff clients hand the delete, including the dependency checks and
+                ' WCF and VBStaff clients hand the delete, including the dependency checks and
                 ' EnforceDelete, to DalvaVanProvider. Events are broadcast only when the provider
                 ' reports success.
-                Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.VBStaff
+                Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.VBStaff
                     Dim MethodResult As New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, MethodResult.ErrorMessage) Then
                         If broadCastEvents Then
@@ -1496,7 +1496,7 @@ Public Class EntityAddress
 
         ' Check if we are extending a windows provider application
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.VBStaff
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.VBStaff
                 If mSysArgs.DalvaVanProvider.DeleteRecordOK(CType(Me, IDataObject), value, thisMethodResult.ErrorMessage, thisMethodResult.WarningMessage, ignoreWarnings) Then
                     thisMethodResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -1699,8 +1699,8 @@ Public Class EntityAddress
         Dim sqlOrderBy As String
         ' Check if we are extending a windows provider application
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.VBStaff
-                ' Windows and VBStaff clients get the provider's table, and the SQL below is not
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.VBStaff
+                ' WCF and VBStaff clients get the provider's table, and the SQL below is not
                 ' used.
                 Return mSysArgs.DalvaVanProvider.ListAsDataTable(CType(Me, IDataObject), filterArgs)
             Case Else
@@ -1895,13 +1895,13 @@ Public Class EntityAddress
     End Function
 
     ''' <summary>
-    ''' No fetch names are handled locally, so clients other than Windows and VBStaff always get a
+    ''' No fetch names are handled locally, so clients other than WCF and VBStaff always get a
     ''' SystemException naming fetchName.
     ''' </summary>
     Public Overrides Function FetchDataSet(ByVal fetchName As String, ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As System.Data.DataSet
         ' Check if we are extending a windows provider application
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.VBStaff
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.VBStaff
                 Return mSysArgs.DalvaVanProvider.FetchDataSet(CType(Me, IDataObject), fetchName, filterArgs)
             Case Else
                 Select Case fetchName
@@ -1912,7 +1912,7 @@ Public Class EntityAddress
     End Function
 
     ''' <summary>
-    ''' No method names are handled locally, so clients other than Windows and VBStaff get False
+    ''' No method names are handled locally, so clients other than WCF and VBStaff get False
     ''' with errmsg set.
     ''' </summary>
     Public Overrides Function PerformGenericOperation( _
@@ -1920,7 +1920,7 @@ Public Class EntityAddress
         ByVal szData As String, _
         ByRef errmsg As String) As Boolean
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.VBStaff
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.VBStaff
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, IDataObject), methodName, szData, errmsg)
             Case Else
                 Select Case methodName
@@ -1932,7 +1932,7 @@ Public Class EntityAddress
     End Function
 
     ''' <summary>
-    ''' No fetch names are handled locally, so clients other than Windows and VBStaff get False with
+    ''' No fetch names are handled locally, so clients other than WCF and VBStaff get False with
     ''' errMsg set.
     ''' </summary>
     Public Overrides Function PerformGenericOperation( _
@@ -1940,7 +1940,7 @@ Public Class EntityAddress
            ByVal dsData As System.Data.DataSet, _
            ByRef errMsg As String) As Boolean
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.VBStaff
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.VBStaff
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, IDataObject), fetchName, dsData, errMsg)
             Case Else
                 Select Case fetchName

@@ -6,7 +6,7 @@ Imports System.Data.Common
 Imports System.Text
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 
 ''' <summary>
 ''' Business object holding one address type record in mDataRow. For ServerSide and SecureClient

@@ -653,7 +653,7 @@ Partial Public Class EntityType
 
             ' Delete children
             method = DeleteChildren(CInt(value), broadCastEvents, ignoreWarnings)
-            If method.Result <> MethodResult.MethodResultStatus.SUCCESS Then
+            If method.Result <> IMethodResult.MethodResultStatus.SUCCESS Then
                 Return method
             End If
 
@@ -689,7 +689,7 @@ Partial Public Class EntityType
     End Function
 
     Public Overrides Function DeleteRecordOK(ByVal value As Object, ByVal ignoreWarnings As Boolean) As IMethodResult
-        Dim imr As New MethodResult(MethodResult.MethodResultStatus.ERR_ARG)
+        Dim imr As New MethodResult(IMethodResult.MethodResultStatus.ERR_ARG)
 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.RadServer, ISystemArguments.ClientTypeIndex.WCFClient
@@ -1198,7 +1198,7 @@ Partial Public Class EntityType
             ' This loads the matched row into this object, replacing any record that was already
             ' open.
             Dim m As IMethodResult = Me.OpenRecordByEntityTypeDescription(code)
-            If m.Result <> MethodResult.MethodResultStatus.SUCCESS Then
+            If m.Result <> IMethodResult.MethodResultStatus.SUCCESS Then
                 ' A failed lookup is thrown so that the catch below builds the message. The result
                 ' reads "Error opening Entity Type 'X'. reason".
                 Throw New Exception(m.ErrorMessage)
@@ -1210,7 +1210,7 @@ Partial Public Class EntityType
         Catch ex As Exception
             ' Every failure, including one from the lookup, is reported as FAIL with the code and
             ' the reason.
-            Return New MethodResult(MethodResult.MethodResultStatus.FAIL, String.Format("Error opening {2} '{0}'. {1}", code, ex.Message, Me.ClassNameAsWords))
+            Return New MethodResult(IMethodResult.MethodResultStatus.FAIL, String.Format("Error opening {2} '{0}'. {1}", code, ex.Message, Me.ClassNameAsWords))
 
         End Try
     End Function

@@ -1,5 +1,5 @@
 Imports DorleZa.Interfaces
-Imports DorleZa.Interfaces.IHardwarePeripheralInputHandler
+Imports InputResult = DorleZa.Interfaces.IHardwarePeripheralInputHandler.InputResult
 
 ''' <summary>
 ''' Reads comma-separated lines where the weight is the third field.

@@ -1021,7 +1021,7 @@ Public Class ExternalPackScan
       MyBase.New(sysArgs, transaction)
    End Sub
 
-   Protected Overrides Sub NewCommon(sysArgs As ISystemArguments, Optional transaction As System.Data.Common.DbTransaction = Nothing)
+   Protected Overrides Sub NewCommon(sysArgs As ISystemArguments, transaction As System.Data.Common.DbTransaction)
       MyBase.NewCommon(sysArgs, transaction)
       ClassNameAsWords = ClassNameToText
       UsesDeletedDate = True

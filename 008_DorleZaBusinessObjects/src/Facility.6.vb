@@ -5,12 +5,6 @@ Imports System.Data.Common
 Partial Public Class Facility
     Inherits Torvovia.Core.BaseBusinessClass
 
-    ''' <summary>
-    ''' The aliased names become the DataTable column names, so grids read "Facility Code" and "Rep
-    ''' Name" rather than the database column names.
-    ''' </summary>
-    Private Const LIST_SQL As String = "SELECT FacilityId, FacilityCode As [Facility Code], RepName As [Rep Name] FROM [dbo].[Facility]"
-
 
 #Region "Remove or Reactivate Child Records"
     'Me is back in its Active State

@@ -723,10 +723,15 @@ Partial Public Class Facility
       End Set
     End Property
 
-    Public ReadOnly Property FreightPayeeCode(Optional ByVal [arithOperator] As String = "=") As System.String
+    Public Property FreightPayeeCode(Optional ByVal [arithOperator] As String = "=") As System.String
       Get
         Return GetFilterValue(TABLE_NAME, "FreightPayeeCode", "")
       End Get
+      Set(ByVal value As String)
+          ' AnsiString sends the value as non-Unicode text, matching the other string
+          ' filters here.
+          Me.SetFilter(Facility.TABLE_NAME, "FreightPayeeCode", DbType.AnsiString, value, arithOperator)
+      End Set
     End Property
 
 

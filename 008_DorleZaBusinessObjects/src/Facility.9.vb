@@ -104,21 +104,6 @@ Partial Public Class Facility
     Partial Public Shadows Class FilterArguments
         Inherits BaseFilterArguments
 
-        ''' <summary>
-        ''' Each property in this class records one criterion through SetFilter, keyed by table and
-        ''' column, with "=" as the operator unless another is given. Column names are repeated as
-        ''' literals here rather than taken from FieldNames, so a column rename has to be made in
-        ''' both places. This property has no getter, so a FreightPayeeCode criterion cannot be read
-        ''' back through this class.
-        ''' </summary>
-        Public WriteOnly Property FreightPayeeCode(Optional ByVal arithOperator As String = "=") As String
-            Set(ByVal value As String)
-                ' AnsiString sends the value as non-Unicode text, matching the other string
-                ' filters here.
-                Me.SetFilter(Facility.TABLE_NAME, "FreightPayeeCode", DbType.AnsiString, value, arithOperator)
-            End Set
-        End Property
-
 
         ''' <summary>
         ''' The getter looks the value up by table and column only, so the operator argument has no

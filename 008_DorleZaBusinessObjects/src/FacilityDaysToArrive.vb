@@ -6,7 +6,7 @@ Imports System.Data.SqlClient
 Imports Microsoft.Practices.EnterpriseLibrary.Data
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 Imports System.Data.Common
 Imports System.Runtime.Serialization
 Imports System.Text

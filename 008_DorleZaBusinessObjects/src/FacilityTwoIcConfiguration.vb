@@ -1749,7 +1749,7 @@ Public Class FacilityTwoIcConfiguration
     ''' Primary key fieldname for this class. Used by HasAccess method where user is return as false for getting a list with filter of 0. 
     ''' </summary>
     ''' <remarks>Autocode</remarks>
-    Public Overrides ReadOnly Property PrimaryKeyIntegerFieldName() As String
+    Public ReadOnly Property PrimaryKeyIntegerFieldName() As String
         Get
             Return "FacilityTwoICConfigurationId"
         End Get

@@ -907,7 +907,7 @@ SaveRecordDbCommandCreateAddParameters(myDb, myDbCommand, bIsInsert)
         End Select
     End Function
 
-    Public Overrides Function DoBackgroundTask(argsString As String, ByRef errMsg As String) As Boolean
+    Public Function DoBackgroundTask(argsString As String, ByRef errMsg As String) As Boolean
         ' No background work exists for this class, so this always reports success.
         Return True
     End Function

@@ -1,6 +1,6 @@
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 Public Class FileImportGenericObjectValidator
 
     ''' <summary>
@@ -9,7 +9,7 @@ Public Class FileImportGenericObjectValidator
     ''' </summary>
     Public Shared Function ValidateObjectCode(ByRef code As String, ByVal requiredField As Boolean) As IMethodResult
         If requiredField AndAlso String.IsNullOrEmpty(code) Then
-            Return New MethodResult(MethodResultStatus.Failed)
+            Return New MethodResult(MethodResultStatus.ValidationFailed)
         Else
             If String.IsNullOrEmpty(code) Then
                 code = "N/A"

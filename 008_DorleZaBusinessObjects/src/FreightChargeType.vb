@@ -1,5 +1,5 @@
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 Imports Torvovia.Core
 Imports System.Data.Common
 Imports System.ComponentModel

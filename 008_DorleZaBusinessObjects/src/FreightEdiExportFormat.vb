@@ -284,7 +284,7 @@
     End Property
 
     <System.ComponentModel.DisplayName("Code")>
-	<Torvovia.Interfaces.RadPropertyKeyAttribute(TABLE_NAME, FieldNames.FreightEdiExportFormatCode)>
+	<Torvovia.Interfaces.RadPropertyKey(TABLE_NAME, FieldNames.FreightEdiExportFormatCode)>
     <System.ComponentModel.DataAnnotations.StringLength(20)>
     <System.ComponentModel.DataAnnotations.Required(ErrorMessage:="Code is required")>
     Public Property FreightEdiExportFormatCode() As String
@@ -298,7 +298,7 @@
 		End Set
 	End Property
     <System.ComponentModel.DisplayName("Description")>
-	<Torvovia.Interfaces.RadPropertyKeyAttribute(TABLE_NAME, FieldNames.FreightEdiExportFormatDescription)>
+	<Torvovia.Interfaces.RadPropertyKey(TABLE_NAME, FieldNames.FreightEdiExportFormatDescription)>
     <System.ComponentModel.DataAnnotations.StringLength(50)>
     <System.ComponentModel.DataAnnotations.Required(ErrorMessage:="Description is required")>
     Public Property FreightEdiExportFormatDescription() As String
@@ -310,7 +310,7 @@
 		End Set
 	End Property
     <System.ComponentModel.DisplayName("Deleted Date")>
-	<Torvovia.Interfaces.RadPropertyKeyAttribute(TABLE_NAME, "DeletedDate")>
+	<Torvovia.Interfaces.RadPropertyKey(TABLE_NAME, "DeletedDate")>
     <System.ComponentModel.DataAnnotations.DisplayFormat(DataFormatString:="{0:dd/MM/yy}")>
     Public Property DeletedDate() As Date
 		Get
@@ -328,7 +328,7 @@
 		End Set
 	End Property
     <System.ComponentModel.DisplayName("Created Date Time")>
-	<Torvovia.Interfaces.RadPropertyKeyAttribute(TABLE_NAME, "CreatedDateTime")>
+	<Torvovia.Interfaces.RadPropertyKey(TABLE_NAME, "CreatedDateTime")>
     <System.ComponentModel.DataAnnotations.DisplayFormat(DataFormatString:="{0:dd/MM/yy}")>
     Public ReadOnly Property CreatedDateTime() As Date
 		Get
@@ -341,7 +341,7 @@
 		End Get
 	End Property
     <System.ComponentModel.DisplayName("Concur Time Stamp")>
-	<Torvovia.Interfaces.RadPropertyKeyAttribute(TABLE_NAME, "ConcurTimeStamp")>
+	<Torvovia.Interfaces.RadPropertyKey(TABLE_NAME, "ConcurTimeStamp")>
     <System.ComponentModel.DataAnnotations.UIHintAttribute("HiddenInput")>
     Public Overrides Property ConcurTimeStamp() As Byte()
 		Get
@@ -357,7 +357,7 @@
 		End Set
 	End Property
     <System.ComponentModel.DisplayName("Freight Edi Url")>
-	<Torvovia.Interfaces.RadPropertyKeyAttribute(TABLE_NAME, "FreightEdiUrl")>
+	<Torvovia.Interfaces.RadPropertyKey(TABLE_NAME, "FreightEdiUrl")>
     <System.ComponentModel.DataAnnotations.DataType(System.ComponentModel.DataAnnotations.DataType.MultilineText)>
     Public Property FreightEdiUrl() As String
 		Get
@@ -368,7 +368,7 @@
 		End Set
 	End Property
     <System.ComponentModel.DisplayName("Freight Edi Username")>
-	<Torvovia.Interfaces.RadPropertyKeyAttribute(TABLE_NAME, "FreightEdiUsername")>
+	<Torvovia.Interfaces.RadPropertyKey(TABLE_NAME, "FreightEdiUsername")>
     <System.ComponentModel.DataAnnotations.StringLength(50)>
     Public Property FreightEdiUsername() As String
 		Get
@@ -379,7 +379,7 @@
 		End Set
 	End Property
     <System.ComponentModel.DisplayName("Freight Edi Password")>
-	<Torvovia.Interfaces.RadPropertyKeyAttribute(TABLE_NAME, "FreightEdiPassword")>
+	<Torvovia.Interfaces.RadPropertyKey(TABLE_NAME, "FreightEdiPassword")>
     <System.ComponentModel.DataAnnotations.StringLength(50)>
     Public Property FreightEdiPassword() As String
 		Get
@@ -390,7 +390,7 @@
 		End Set
 	End Property
     <System.ComponentModel.DisplayName("Export Folder")>
-	<Torvovia.Interfaces.RadPropertyKeyAttribute(TABLE_NAME, "ExportFolder")>
+	<Torvovia.Interfaces.RadPropertyKey(TABLE_NAME, "ExportFolder")>
     <System.ComponentModel.DataAnnotations.StringLength(100)>
     Public Property ExportFolder() As String
 		Get
@@ -401,7 +401,7 @@
 		End Set
 	End Property
     <System.ComponentModel.DisplayName("Email Address")>
-	<Torvovia.Interfaces.RadPropertyKeyAttribute(TABLE_NAME, "EmailAddress")>
+	<Torvovia.Interfaces.RadPropertyKey(TABLE_NAME, "EmailAddress")>
     <System.ComponentModel.DataAnnotations.DataType(System.ComponentModel.DataAnnotations.DataType.EmailAddress)>
     Public Property EmailAddress() As String
 		Get
@@ -586,7 +586,7 @@
         End Try
         Return result
     End Function
-    Public Sub SaveRecord(ByRef myDb As Microsoft.Practices.EnterpriseLibrary.Data.Database, ByVal broadCastEvents As Boolean)
+    Public Overloads Sub SaveRecord(ByRef myDb As Microsoft.Practices.EnterpriseLibrary.Data.Database, ByVal broadCastEvents As Boolean)
         Throw New Exception("SaveRecord(ByRef myDb As Microsoft.Practices.EnterpriseLibrary.Data.Database, ByVal broadCastEvents As Boolean) is Depreciated.")
     End Sub
 

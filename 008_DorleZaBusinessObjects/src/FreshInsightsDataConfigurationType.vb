@@ -4,7 +4,7 @@ Imports System.ComponentModel
 Imports System.ComponentModel.DataAnnotations
 Imports System.Data.Common
 Imports System.Runtime.Serialization
-Imports Torvovia.Interfaces.ISystemArguments
+Imports ClientTypeIndex = Torvovia.Interfaces.ISystemArguments.ClientTypeIndex
 
 <DataContract>
 Public Class FreshInsightsDataConfigurationType

@@ -826,7 +826,7 @@ Imports System.Runtime.Serialization
 	End Function
 
 
-	Private Function Functionalitys(ByVal filterArgs As IFilterArguments) As IQueryable(Of Functionality)
+	Private Shadows Function Functionalitys(ByVal filterArgs As IFilterArguments) As IQueryable(Of Functionality)
 
 		Dim qList As New List(Of Functionality)
 		Dim sqlSelect As String = "SELECT  FunctionalityId, FunctionalityType, DeletedDate, CreatedDateTime, ConcurTimeStamp FROM [dbo].[Functionality]"
@@ -1050,7 +1050,7 @@ Imports System.Runtime.Serialization
 	End Function
 
 
-	Private Function ListAsFunctionalitys(ByVal filterArgs As IFilterArguments) As List(Of Functionality)
+	Private Shadows Function ListAsFunctionalitys(ByVal filterArgs As IFilterArguments) As List(Of Functionality)
 
 		Dim qList As New List(Of Functionality)
 		Dim sqlSelect As String = "SELECT  FunctionalityId, FunctionalityType, DeletedDate, CreatedDateTime, ConcurTimeStamp FROM [dbo].[Functionality]"

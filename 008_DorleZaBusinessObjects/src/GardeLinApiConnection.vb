@@ -484,10 +484,10 @@ End Function
 
        Dim ValidateResults As List(Of IValidateRecordResult)
 
-       ' WebAPI and Windows clients hand the whole save to the data provider. Local validation,
+       ' WebAPI and WCF clients hand the whole save to the data provider. Local validation,
        ' the concurrency check, auditing and AcceptChanges below run only for other client types.
        Select Case mSysArgs.ClientType
-           Case ISystemArguments.ClientTypeIndex.WebAPI, ISystemArguments.ClientTypeIndex.Windows
+           Case ISystemArguments.ClientTypeIndex.WebAPI, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                Dim _methodResultSave As New Torvovia.Core.MethodResult
                If mSysArgs.DalvaVanProvider.SaveRecordData(Me, _methodResultSave.ErrorMessage) = True Then
                    If broadCastEvents = True Then
@@ -561,7 +561,7 @@ End Function
 
    Public Overrides Function SaveCheckedListData(ByVal datObject As Torvovia.Interfaces.IDataObject, ByVal parentObjectTypeName As String, ByVal parentId As Object, ByVal checkedValues() As Object, ByVal unCheckedValues() As Object, ByVal optionalArgument As Object) As Torvovia.Interfaces.IMethodResult
 	Select Case mSysArgs.ClientType
-		Case ISystemArguments.ClientTypeIndex.WebAPI, ISystemArguments.ClientTypeIndex.Windows
+		Case ISystemArguments.ClientTypeIndex.WebAPI, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                Dim _methodResultSave As New Torvovia.Core.MethodResult
                If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, _methodResultSave.ErrorMessage) = True Then
                    _methodResultSave.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
@@ -798,7 +798,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
            Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.BusinessRuleFailure, "Unable to delete GardeLin Api Connection & record where GardeLinApiConnectionId has not been specified.")
 	End If
 	Select Case mSysArgs.ClientType
-		Case ISystemArguments.ClientTypeIndex.WebAPI, ISystemArguments.ClientTypeIndex.Windows
+		Case ISystemArguments.ClientTypeIndex.WebAPI, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                Dim _methodResultSave As New Torvovia.Core.MethodResult
                If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, _methodResultSave.ErrorMessage) = True Then
                    If broadCastEvents = True Then
@@ -871,7 +871,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
 	' failure.
 	Dim _methodResult As New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.BusinessRuleFailure)
 	Select Case mSysArgs.ClientType
-		Case ISystemArguments.ClientTypeIndex.WebAPI, ISystemArguments.ClientTypeIndex.Windows
+		Case ISystemArguments.ClientTypeIndex.WebAPI, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, _methodResult.ErrorMessage, _methodResult.WarningMessage, ignoreWarnings) = True Then
                    _methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                Else
@@ -1113,7 +1113,7 @@ End Function
 ''' <remarks></remarks>
 Public Overrides Function ListAsDataTable(ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As System.Data.DataTable
 	Select Case mSysArgs.ClientType
-		Case ISystemArguments.ClientTypeIndex.WebAPI, ISystemArguments.ClientTypeIndex.Windows
+		Case ISystemArguments.ClientTypeIndex.WebAPI, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
            Case Else
 			Dim sSql As String
@@ -1203,7 +1203,7 @@ Public Overrides Function FetchList(ByVal filterArgs As Torvovia.Interfaces.IFil
    End Function
    Public Overrides Function FetchDataSet(ByVal fetchName As String, ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As DataSet
        Select Case mSysArgs.ClientType
-           Case ISystemArguments.ClientTypeIndex.WebAPI, ISystemArguments.ClientTypeIndex.Windows
+           Case ISystemArguments.ClientTypeIndex.WebAPI, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
            Case Else
                ' The local path supports no fetch names, so every name throws.
@@ -1215,7 +1215,7 @@ Public Overrides Function FetchList(ByVal filterArgs As Torvovia.Interfaces.IFil
    End Function
    Public Overrides Function PerformGenericOperation(ByVal methodName As String, ByVal szData As String, ByRef errmsg As String) As Boolean
        Select Case mSysArgs.ClientType
-           Case ISystemArguments.ClientTypeIndex.WebAPI, ISystemArguments.ClientTypeIndex.Windows
+           Case ISystemArguments.ClientTypeIndex.WebAPI, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
            Case Else
                ' The local path supports no operation names. Every call returns False with errmsg
@@ -1229,7 +1229,7 @@ Public Overrides Function FetchList(ByVal filterArgs As Torvovia.Interfaces.IFil
    End Function
    Public Overrides Function PerformGenericOperation(ByVal fetchName As String, ByVal dsData As DataSet, ByRef errMsg As String) As Boolean
        Select Case mSysArgs.ClientType
-           Case ISystemArguments.ClientTypeIndex.WebAPI, ISystemArguments.ClientTypeIndex.Windows
+           Case ISystemArguments.ClientTypeIndex.WebAPI, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
            Case Else
                Select Case fetchName

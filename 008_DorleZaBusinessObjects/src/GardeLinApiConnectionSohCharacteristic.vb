@@ -6,7 +6,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 Imports DorleZa.Interfaces
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 
 ''' <summary>
 ''' One row per pair of sales platform connection and characteristic type, with CharacteristicValues

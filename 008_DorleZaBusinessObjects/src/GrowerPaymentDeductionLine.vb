@@ -1,7 +1,6 @@
 Imports System.Data.Common
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IObjectEvents
 
 <Global.System.Runtime.Serialization.DataContractAttribute()> _
 Public Class GrowerPaymentDeductionLine

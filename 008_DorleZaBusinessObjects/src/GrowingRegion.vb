@@ -313,7 +313,7 @@ Imports System.Data.SqlClient
         Public Overrides Function OpenRecord(ByVal value As Object) As IMethodResult
             ' Nothing converts to 0 and is refused the same way.
             If CInt(value) = 0 Then
-                Return New MethodResult(MethodResult.MethodResultStatus.Failed, "Unable to open record where Id has not been specified.")
+                Return New MethodResult(IMethodResult.MethodResultStatus.Failed, "Unable to open record where Id has not been specified.")
             Else
                 Dim interimFilterArgs As New FilterArguments
                 With interimFilterArgs
@@ -368,9 +368,9 @@ Imports System.Data.SqlClient
                     ' concurrency check and ReOpenRequired are not handled in this process.
                     If mSysArgs.DalvaVanProvider.SaveRecordData(CType(Me, IDataObject), interimResultMethod.ErrorMessage) Then
                         If broadCastEvents = True Then Broadcast(zalbeRexAction, ID)
-                        interimResultMethod.Result = MethodResult.MethodResultStatus.Success
+                        interimResultMethod.Result = IMethodResult.MethodResultStatus.Success
                     Else
-                        interimResultMethod.Result = MethodResult.MethodResultStatus.Error
+                        interimResultMethod.Result = IMethodResult.MethodResultStatus.Error
                     End If
                     Return interimResultMethod
                 Case Else
@@ -390,7 +390,7 @@ Imports System.Data.SqlClient
                     ' Once validation passes, an unchanged record is reported as saved without a
                     ' database call, and no events are broadcast.
                     If Not HasChanges() Then
-                        Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                        Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 
                     Try
@@ -407,7 +407,7 @@ Imports System.Data.SqlClient
                             ' of the record then reapply these changes.
                             ReOpenRequired = True
                             Return New MethodResult( _
-                                  MethodResult.MethodResultStatus.DatabaseConcurrency)
+                                  IMethodResult.MethodResultStatus.DatabaseConcurrency)
                         End If
 
                         'Save returned id to datbase object
@@ -427,7 +427,7 @@ Imports System.Data.SqlClient
                         ' update.
                         MyBase.OldId = ID
                         mbIsNew = False
-                        mr.Result = MethodResult.MethodResultStatus.Success
+                        mr.Result = IMethodResult.MethodResultStatus.Success
                     Catch ex As Exception
                         mr = New MethodResult("Error Saving Growing Region", ex)
                     End Try
@@ -441,9 +441,9 @@ Imports System.Data.SqlClient
                     Dim mr As New MethodResult
                     If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues,
                          unCheckedValues, optionalArgument, mr.ErrorMessage) Then
-                        mr.Result = MethodResult.MethodResultStatus.Success
+                        mr.Result = IMethodResult.MethodResultStatus.Success
                     Else
-                        mr.Result = MethodResult.MethodResultStatus.Error
+                        mr.Result = IMethodResult.MethodResultStatus.Error
                     End If
                     Return mr
                 Case Else
@@ -463,7 +463,7 @@ Imports System.Data.SqlClient
                             If Not RecordExists(filterArgs) Then
                                 AddNew()
                                 Dim mr As IMethodResult = SaveRecord(False)
-                                If mr.Result <> MethodResult.MethodResultStatus.Success Then
+                                If mr.Result <> IMethodResult.MethodResultStatus.Success Then
                                     Return mr
                                 End If
                             End If
@@ -477,7 +477,7 @@ Imports System.Data.SqlClient
                                 ' later deletes through it skip the already-deleted shortcut.
                                 Me.EnforceDelete = True
                                 Dim mr As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
-                                If mr.Result <> MethodResult.MethodResultStatus.Success Then
+                                If mr.Result <> IMethodResult.MethodResultStatus.Success Then
                                     Return mr
                                 End If
                             End If
@@ -641,7 +641,7 @@ Imports System.Data.SqlClient
             ' Equals compares the boxed type as well as the value, so only an Integer zero is
             ' rejected here.
             If value.Equals(0) Then
-                Return New MethodResult(MethodResult.MethodResultStatus.Failed, "Unable to delete " & ClassNameAsWords & " & record where GrowingRegionId has not been specified.")
+                Return New MethodResult(IMethodResult.MethodResultStatus.Failed, "Unable to delete " & ClassNameAsWords & " & record where GrowingRegionId has not been specified.")
             End If
 
             Select Case mSysArgs.ClientType
@@ -649,9 +649,9 @@ Imports System.Data.SqlClient
                     Dim interimResultMethod As New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, interimResultMethod.ErrorMessage) Then
                         If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
-                        interimResultMethod.Result = MethodResult.MethodResultStatus.Success
+                        interimResultMethod.Result = IMethodResult.MethodResultStatus.Success
                     Else
-                        interimResultMethod.Result = MethodResult.MethodResultStatus.Error
+                        interimResultMethod.Result = IMethodResult.MethodResultStatus.Error
                     End If
                     Return interimResultMethod
                 Case Else
@@ -663,17 +663,17 @@ Imports System.Data.SqlClient
                         ' EnforceDelete is set. Active records hold Constants.EmptyDateValue,
                         ' which must therefore be later than the server date or every active
                         ' record would be skipped here.
-                        If Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Me.EnforceDelete = False Then Return New MethodResult(MethodResult.MethodResultStatus.Success)
-                        If interimResultMethod.Result <> MethodResult.MethodResultStatus.Success Then Return interimResultMethod
+                        If Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Me.EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+                        If interimResultMethod.Result <> IMethodResult.MethodResultStatus.Success Then Return interimResultMethod
                         ' ignoreWarnings is forced to True here, so only linked payment pools and
                         ' suppliers stop the delete. The caller's ignoreWarnings only reaches
                         ' DeleteChildren.
                         interimResultMethod = DeleteRecordOK(value, True)
-                        If interimResultMethod.Result <> MethodResult.MethodResultStatus.Success Then Return interimResultMethod
+                        If interimResultMethod.Result <> IMethodResult.MethodResultStatus.Success Then Return interimResultMethod
 
                         ' Delete child records
                         interimResultMethod = DeleteChildren(CInt(value), broadCastEvents, ignoreWarnings)
-                        If interimResultMethod.Result <> MethodResult.MethodResultStatus.Success Then Return interimResultMethod
+                        If interimResultMethod.Result <> IMethodResult.MethodResultStatus.Success Then Return interimResultMethod
 
                         Dim filterArgs As New FilterArguments
                         With filterArgs
@@ -690,7 +690,7 @@ Imports System.Data.SqlClient
                         DeleteRecordAudit()
 
                         If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
-                        Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                        Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     Catch ex As Exception
                         If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
@@ -705,13 +705,13 @@ Imports System.Data.SqlClient
                 Case ISystemArguments.ClientTypeIndex.WebClient, ISystemArguments.ClientTypeIndex.Service
                     Dim interimResultMethod As New MethodResult(IMethodResult.MethodResultStatus.Failed)
                     If mSysArgs.DalvaVanProvider.DeleteRecordOK(CType(Me, IDataObject), value, interimResultMethod.ErrorMessage, interimResultMethod.WarningMessage, ignoreWarnings) Then
-                        interimResultMethod.Result = MethodResult.MethodResultStatus.Success
+                        interimResultMethod.Result = IMethodResult.MethodResultStatus.Success
                     Else
-                        interimResultMethod.Result = MethodResult.MethodResultStatus.Failed
+                        interimResultMethod.Result = IMethodResult.MethodResultStatus.Failed
                     End If
                     Return interimResultMethod
                 Case Else
-                    Dim errorResult As New MethodResult(MethodResult.MethodResultStatus.Failed)
+                    Dim errorResult As New MethodResult(IMethodResult.MethodResultStatus.Failed)
                     Dim interClassName As String = Me.ClassNameAsWords
 
                     Dim interCnt As Integer
@@ -731,12 +731,12 @@ Imports System.Data.SqlClient
                     If Len(errorResult.ErrorMessage) > 0 Then
                         Return errorResult
                     ElseIf ignoreWarnings Then
-                        Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                        Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     Else
                         If Len(errorResult.WarningMessage) > 0 Then
                             Return errorResult
                         Else
-                            errorResult.Result = MethodResult.MethodResultStatus.Success
+                            errorResult.Result = IMethodResult.MethodResultStatus.Success
                             Return errorResult
                         End If
                     End If
@@ -761,7 +761,7 @@ Imports System.Data.SqlClient
             Try
                 ' Nothing cascades here. Linked records are blocked by DeleteRecordOK rather than
                 ' removed.
-                myResult = New MethodResult(MethodResult.MethodResultStatus.Success)
+                myResult = New MethodResult(IMethodResult.MethodResultStatus.Success)
             Catch ex As Exception
                 myResult = New MethodResult("Error deleting child records for Growing Region", ex)
             End Try
@@ -1373,7 +1373,7 @@ Imports System.Data.SqlClient
 
                 ' Only a Failed result gets the fixed required-field message. Other results go on
                 ' to the lookup.
-                If mResult.Result = MethodResult.MethodResultStatus.Failed Then
+                If mResult.Result = IMethodResult.MethodResultStatus.Failed Then
                     mResult.ErrorMessage = "Growing Region is required"
                     Return mResult
                 End If
@@ -1381,12 +1381,12 @@ Imports System.Data.SqlClient
                 Dim r = OpenRecordByGrowingRegionCode(code)
                 ' A code that does not open a record becomes an exception, so the catch below
                 ' reports it with the code as an Error result.
-                If r.Result <> MethodResult.MethodResultStatus.Success Then Throw New Exception(r.ErrorMessage)
+                If r.Result <> IMethodResult.MethodResultStatus.Success Then Throw New Exception(r.ErrorMessage)
                 r = Nothing
                 ' On a successful lookup, the validator's own result is returned.
                 Return mResult
             Catch ex As Exception
-                Return New MethodResult(MethodResult.MethodResultStatus.Error, String.Format("Error opening growing region {0}. {1}", code, ex.Message))
+                Return New MethodResult(IMethodResult.MethodResultStatus.Error, String.Format("Error opening growing region {0}. {1}", code, ex.Message))
 
             End Try
 

@@ -193,7 +193,7 @@ Public Class HandlingUnit
     <DisplayName("Deleted Date")>
     <RadPropertyKey(TABLE_NAME, FieldNames.DeletedDate)>
     <DisplayFormat(DataFormatString:="{0:dd/MM/yy}")>
-    Public Overrides Property DeletedDate() As Date
+    Public Property DeletedDate() As Date
         Get
             Return mDataRow(FieldNames.DeletedDate)
         End Get

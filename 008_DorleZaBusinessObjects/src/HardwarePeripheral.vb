@@ -150,7 +150,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
     ''' StringLength(20) is only declared as an attribute. Neither the setter nor ValidateRecord
     ''' checks the length.
     ''' </summary>
-    <RadPropertyKeyAttribute("[dbo].[HardwarePeripheral]", "HardwarePeripheralCode"), _
+    <RadPropertyKey("[dbo].[HardwarePeripheral]", "HardwarePeripheralCode"), _
         StringLength(20), _
         Required(ErrorMessage:="Code is required"), _
         DisplayName("Code")> _
@@ -167,7 +167,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         End Set
     End Property
 
-    <RadPropertyKeyAttribute("[dbo].[HardwarePeripheral]", "HardwarePeripheralDescription"), _
+    <RadPropertyKey("[dbo].[HardwarePeripheral]", "HardwarePeripheralDescription"), _
         StringLength(50), _
         Required(ErrorMessage:="Description is required"), _
         DisplayName("Description")> _
@@ -183,7 +183,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         End Set
     End Property
 
-    <RadPropertyKeyAttribute("[dbo].[HardwarePeripheral]", "HardwareCommsMethodId"), _
+    <RadPropertyKey("[dbo].[HardwarePeripheral]", "HardwareCommsMethodId"), _
         Required(ErrorMessage:="Hardware Comms Method is required"), _
         UIHint("DDLHardwareCommsMethods"), _
         RadListFilterAttribute(True, 0), _
@@ -235,7 +235,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         End Get
     End Property
 
-    <RadPropertyKeyAttribute("[dbo].[HardwarePeripheral]", "HardwareDataFormatId"), _
+    <RadPropertyKey("[dbo].[HardwarePeripheral]", "HardwareDataFormatId"), _
         Required(ErrorMessage:="Hardware Data Format is required"), _
         UIHint("DDLHardwareDataFormats"), _
         RadListFilterAttribute(True, 0), _
@@ -287,7 +287,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
     ''' Despite Required, ValidateRecord asks for an address only when HardwareCommsMethodId is
     ''' 1.
     ''' </summary>
-    <RadPropertyKeyAttribute("[dbo].[HardwarePeripheral]", "IPAddress"), _
+    <RadPropertyKey("[dbo].[HardwarePeripheral]", "IPAddress"), _
         StringLength(20), _
         Required(ErrorMessage:="IPAddress is required"), _
         DisplayName("IPAddress")> _
@@ -303,7 +303,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         End Set
     End Property
 
-    <RadPropertyKeyAttribute("[dbo].[HardwarePeripheral]", "Port"), _
+    <RadPropertyKey("[dbo].[HardwarePeripheral]", "Port"), _
         Required(ErrorMessage:="Port is required"), _
         DisplayName("Port")> _
     Public Property Port() As Integer
@@ -317,7 +317,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         End Set
     End Property
 
-    <RadPropertyKeyAttribute("[dbo].[HardwarePeripheral]", "ComPort"), _
+    <RadPropertyKey("[dbo].[HardwarePeripheral]", "ComPort"), _
         StringLength(20), _
         Required(ErrorMessage:="Com Port is required"), _
         DisplayName("Com Port")> _
@@ -333,7 +333,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         End Set
     End Property
 
-    <RadPropertyKeyAttribute("[dbo].[HardwarePeripheral]", "BaudRate"), _
+    <RadPropertyKey("[dbo].[HardwarePeripheral]", "BaudRate"), _
         Required(ErrorMessage:="Baud Rate is required"), _
         DisplayName("Baud Rate")> _
     Public Property BaudRate() As Integer
@@ -347,7 +347,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         End Set
     End Property
 
-    <RadPropertyKeyAttribute("[dbo].[HardwarePeripheral]", "DataBits"), _
+    <RadPropertyKey("[dbo].[HardwarePeripheral]", "DataBits"), _
         Required(ErrorMessage:="Data Bits is required"), _
         DisplayName("Data Bits")> _
     Public Property DataBits() As Integer
@@ -361,7 +361,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         End Set
     End Property
 
-    <RadPropertyKeyAttribute("[dbo].[HardwarePeripheral]", "Parity"), _
+    <RadPropertyKey("[dbo].[HardwarePeripheral]", "Parity"), _
         Required(ErrorMessage:="Parity is required"), _
         DisplayName("Parity")> _
     Public Property Parity() As Integer
@@ -375,7 +375,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         End Set
     End Property
 
-    <RadPropertyKeyAttribute("[dbo].[HardwarePeripheral]", "DeletedDate"), _
+    <RadPropertyKey("[dbo].[HardwarePeripheral]", "DeletedDate"), _
         DisplayFormat(DataFormatString:="{0:dd/MM/yy}"), _
         DisplayName("Deleted Date")> _
     Public Property DeletedDate() As Date
@@ -393,7 +393,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         End Set
     End Property
 
-    <RadPropertyKeyAttribute("[dbo].[HardwarePeripheral]", "CreatedDateTime"), _
+    <RadPropertyKey("[dbo].[HardwarePeripheral]", "CreatedDateTime"), _
         DisplayFormat(DataFormatString:="{0:dd/MM/yy}"), _
         DisplayName("Created Date Time")> _
     Public ReadOnly Property CreatedDateTime() As Date
@@ -406,7 +406,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         End Get
     End Property
 
-    <RadPropertyKeyAttribute("[dbo].[HardwarePeripheral]", "ConcurTimeStamp"), _
+    <RadPropertyKey("[dbo].[HardwarePeripheral]", "ConcurTimeStamp"), _
         UIHint("HiddenInput"), _
         DisplayName("Concur Time Stamp")> _
     Public Overrides Property ConcurTimeStamp() As Byte()

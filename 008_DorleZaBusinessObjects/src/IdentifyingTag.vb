@@ -69,7 +69,7 @@ Public Class IdentifyingTag
 
 #Region " Properties "
 
-	Public Overrides Function CreateInstanceOfFilterArguments() As Interfaces.IFilterArguments
+	Public Overrides Function CreateInstanceOfFilterArguments() As Torvovia.Interfaces.IFilterArguments
 		Return New IdentifyingTag.FilterArguments
 	End Function
 
@@ -273,7 +273,7 @@ Public Class IdentifyingTag
 						.AddNew()
 					Else
 						Dim ret As IMethodResult = .OpenRecord(Me.TagTypeId)
-						If ret.Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then
+						If ret.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
 							' The cache is dropped before throwing, so the next read tries the
 							' lookup again instead of returning a half-opened object.
 							_tagType = Nothing
@@ -388,13 +388,13 @@ Public Class IdentifyingTag
 
 	End Function
 
-	Public Overrides Function OpenRecordByFilterArguments(ByVal filterArgs As IFilterArguments) As Interfaces.IMethodResult
+	Public Overrides Function OpenRecordByFilterArguments(ByVal filterArgs As IFilterArguments) As Torvovia.Interfaces.IMethodResult
 
 		Return MyBase.OpenRecordByFilterArguments(filterArgs)
 
 	End Function
 
-	Public Function OpenRecordByIdentifyingTagCode(ByVal identifyingTagCode As String) As Interfaces.IMethodResult
+	Public Function OpenRecordByIdentifyingTagCode(ByVal identifyingTagCode As String) As Torvovia.Interfaces.IMethodResult
 
 		Dim args As FilterArguments = New FilterArguments()
 		With args
@@ -465,7 +465,7 @@ Public Class IdentifyingTag
 		End If
 
 		If Not Me.HasChanges Then
-			Return New MethodResult(Interfaces.IMethodResult.MethodResultStatus.Success)
+			Return New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
 		End If
 
 		Try
@@ -501,7 +501,7 @@ Public Class IdentifyingTag
 			' CreateUpdateDbCommand sends OldId as @WhereId.
 			Me.OldId = Me.ID
 			mbIsNew = False
-			ret.Result = Interfaces.IMethodResult.MethodResultStatus.Success
+			ret.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
 
 		Catch ex As Exception
 			ret = New MethodResult("Error Saving Identifying Tag", ex)
@@ -874,7 +874,7 @@ Public Class IdentifyingTag
 	' non-empty WarningMessage if ignoreWarnings = False. Set WarningMessage to vbNullString to bypass
 	' any warnings.  
 	Public Overrides Function DeleteRecordOK(ByVal value As Object, _
-																  ByVal ignoreWarnings As Boolean) As Interfaces.IMethodResult
+																  ByVal ignoreWarnings As Boolean) As Torvovia.Interfaces.IMethodResult
 
 		Dim ret As New MethodResult(IMethodResult.MethodResultStatus.ReturnsNoRows)
 		Select Case mSysArgs.ClientType
@@ -1245,7 +1245,7 @@ Public Class IdentifyingTag
 
 	End Function
 
-	Public Function ListAsIdentifyingTags() As List(Of IdentifyingTag)
+	Public Overloads Function ListAsIdentifyingTags() As List(Of IdentifyingTag)
 
 		' Passes Nothing instead of new FilterArguments, so the default deleted-date parameter
 		' is not applied. IdentifyingTags() does apply it.
@@ -1436,7 +1436,7 @@ Public Class IdentifyingTag
 
 	End Sub
 
-	Public Sub New(ByVal sysArgs As Interfaces.ISystemArguments)
+	Public Sub New(ByVal sysArgs As Torvovia.Interfaces.ISystemArguments)
 
 		MyBase.New(sysArgs)
 
@@ -1448,14 +1448,14 @@ Public Class IdentifyingTag
 
 	End Sub
 
-	Public Sub New(ByVal sysArgs As Interfaces.ISystemArguments, _
+	Public Sub New(ByVal sysArgs As Torvovia.Interfaces.ISystemArguments, _
 					   ByVal transaction As System.Data.Common.DbTransaction)
 
 		MyBase.New(sysArgs, transaction)
 
 	End Sub
 
-	Protected Overrides Sub NewCommon(ByVal sysArgs As Interfaces.ISystemArguments,
+	Protected Overrides Sub NewCommon(ByVal sysArgs As Torvovia.Interfaces.ISystemArguments,
 																	ByVal transaction As System.Data.Common.DbTransaction)
 
 		MyBase.NewCommon(sysArgs, transaction)
@@ -1567,7 +1567,7 @@ Public Class IdentifyingTag
 	' **Issue12206
 	' Modified this routine quite a bit to cover dealing with relating Tags to either
 	' Packaging Material or Product.
-	Public Shared Function AddTagsToDataTable(sysArgs As Interfaces.ISystemArguments,
+	Public Shared Function AddTagsToDataTable(sysArgs As Torvovia.Interfaces.ISystemArguments,
 																						tagTypeId As TagType.TagTypeIndex,
 																					 table As DataTable,
 																					 relatedColumnName As String,

@@ -1,6 +1,5 @@
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.ISystemArguments
 
 Imports System.ComponentModel
 Imports System.ComponentModel.DataAnnotations

@@ -8,7 +8,7 @@ Imports System.ComponentModel.DataAnnotations
 Imports System.Runtime.Serialization
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 
 Imports DorleZa.Models
 Imports DorleZa.DapperObjects
@@ -32,7 +32,7 @@ Public Class InvoiceApproval
 
 #Region " Public Shared Member Functions "
 
-	Public Overrides Function CreateInstanceOfFilterArguments() As Interfaces.IFilterArguments
+	Public Overrides Function CreateInstanceOfFilterArguments() As Torvovia.Interfaces.IFilterArguments
 		Return New FilterArguments
 	End Function
 
@@ -164,8 +164,8 @@ Public Class InvoiceApproval
 					If Me.InvoiceTypeId = -1 Then
 						.AddNew()
 					Else
-						Dim mr As Interfaces.IMethodResult = .OpenRecord(Me.InvoiceTypeId)
-						If mr.Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then
+						Dim mr As Torvovia.Interfaces.IMethodResult = .OpenRecord(Me.InvoiceTypeId)
+						If mr.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
 							_invoiceType = Nothing
 							Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & mr.ErrorMessage)
 						End If
@@ -220,8 +220,8 @@ Public Class InvoiceApproval
 					If Me.AppUserId = -1 Then
 						.AddNew()
 					Else
-						Dim mr As Interfaces.IMethodResult = .OpenRecord(Me.AppUserId)
-						If mr.Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then
+						Dim mr As Torvovia.Interfaces.IMethodResult = .OpenRecord(Me.AppUserId)
+						If mr.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
 							_appUser = Nothing
 							Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & mr.ErrorMessage)
 						End If
@@ -360,7 +360,7 @@ Public Class InvoiceApproval
 		Return FieldNames.ToArray()
 	End Function
 
-	Public Overrides Function OpenRecord(ByVal value As Object) As Interfaces.IMethodResult
+	Public Overrides Function OpenRecord(ByVal value As Object) As Torvovia.Interfaces.IMethodResult
 		' CInt(Nothing) is 0, so a missing value is also rejected here.
 		If CInt(value) = 0 Then Return New MethodResult(MethodResultStatus.UserError, "Unable to open record where Id has not been specified.")
 
@@ -372,11 +372,11 @@ Public Class InvoiceApproval
 		Return OpenRecordByFilterArguments(filters)
 	End Function
 
-	Public Overrides Function OpenRecordByFilterArguments(ByVal filterArgs As Interfaces.IFilterArguments) As Interfaces.IMethodResult
+	Public Overrides Function OpenRecordByFilterArguments(ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As Torvovia.Interfaces.IMethodResult
 		Return MyBase.OpenRecordByFilterArguments(filterArgs)
 	End Function
 
-	Public Overrides Function SaveRecord() As Interfaces.IMethodResult
+	Public Overrides Function SaveRecord() As Torvovia.Interfaces.IMethodResult
 		Return MyBase.SaveRecord()
 	End Function
 
@@ -385,16 +385,16 @@ Public Class InvoiceApproval
 	''' direct path runs field validation, then the database timestamp check, and only then
 	''' skips unchanged rows. A stale timestamp is therefore reported even when nothing changed.
 	''' </summary>
-	Public Overrides Function SaveRecord(ByVal broadCastEvents As Boolean) As Interfaces.IMethodResult
+	Public Overrides Function SaveRecord(ByVal broadCastEvents As Boolean) As Torvovia.Interfaces.IMethodResult
 		Dim mr As New MethodResult
-		Dim rAction As Interfaces.IObjectEvents.zalbeRexAction
+		Dim rAction As Torvovia.Interfaces.IObjectEvents.zalbeRexAction
 
 		' The action is fixed before saving because mbIsNew is cleared after a successful
 		' insert.
 		If mbIsNew Then
-			rAction = Interfaces.IObjectEvents.zalbeRexAction.ActionAdd
+			rAction = Torvovia.Interfaces.IObjectEvents.zalbeRexAction.ActionAdd
 		Else
-			rAction = Interfaces.IObjectEvents.zalbeRexAction.ActionEdit
+			rAction = Torvovia.Interfaces.IObjectEvents.zalbeRexAction.ActionEdit
 		End If
 
 		Select Case mSysArgs.ClientType
@@ -402,9 +402,9 @@ Public Class InvoiceApproval
 				Dim saveResult As New MethodResult
 				If mSysArgs.DalvaVanProvider.SaveRecordData(Me, saveResult.ErrorMessage) Then
 					If broadCastEvents Then Me.Broadcast(rAction, Me.ID)
-					saveResult.Result = Interfaces.IMethodResult.MethodResultStatus.Success
+					saveResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
 				Else
-					saveResult.Result = Interfaces.IMethodResult.MethodResultStatus.ServerError
+					saveResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.ServerError
 				End If
 				Return saveResult
 
@@ -412,7 +412,7 @@ Public Class InvoiceApproval
 				' Cleared first so that only this attempt's outcome can set it.
 				Me.ReOpenRequired = False
 
-				Dim validationErrors As List(Of Interfaces.IValidateRecordResult) = Me.ValidateRecord
+				Dim validationErrors As List(Of Torvovia.Interfaces.IValidateRecordResult) = Me.ValidateRecord
 				ValidateRecordUsingDatabase(validationErrors)
 				If validationErrors.Count > 0 Then Return New MethodResult(validationErrors)
 				If Me.HasChanges = False Then Return New MethodResult(MethodResultStatus.Success)
@@ -448,7 +448,7 @@ Public Class InvoiceApproval
 					' IsTimeStampCurrent both look the row up by OldId.
 					OldId = Me.ID
 					mbIsNew = False
-					mr.Result = Interfaces.IMethodResult.MethodResultStatus.Success
+					mr.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
 				Catch ex As Exception
 					' Any exception becomes a failed MethodResult and is not rethrown. The row
 					' keeps its pending changes and mbIsNew is unchanged.
@@ -465,14 +465,14 @@ Public Class InvoiceApproval
 	''' first failed save or delete and returns that result, and nothing here undoes rows
 	''' already changed.
 	''' </summary>
-	Public Overrides Function SaveCheckedListData(ByVal datObject As Interfaces.IDataObject, ByVal parentObjectTypeName As String, ByVal parentId As Object, ByVal checkedValues() As Object, ByVal unCheckedValues() As Object, ByVal optionalArgument As Object) As Interfaces.IMethodResult
+	Public Overrides Function SaveCheckedListData(ByVal datObject As Torvovia.Interfaces.IDataObject, ByVal parentObjectTypeName As String, ByVal parentId As Object, ByVal checkedValues() As Object, ByVal unCheckedValues() As Object, ByVal optionalArgument As Object) As Torvovia.Interfaces.IMethodResult
 		Select Case mSysArgs.ClientType
 			Case ISystemArguments.ClientTypeIndex.FreshWeb, ISystemArguments.ClientTypeIndex.FreshWin
 				Dim result As New MethodResult
 				If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, result.ErrorMessage) Then
-					result.Result = Interfaces.IMethodResult.MethodResultStatus.Success
+					result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
 				Else
-					result.Result = Interfaces.IMethodResult.MethodResultStatus.ServerError
+					result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.ServerError
 				End If
 				Return result
 
@@ -488,8 +488,8 @@ Public Class InvoiceApproval
 						.ClearFilterParameters()
 						If Me.RecordExists(filters) = False Then
 							Me.AddNew()
-							Dim mr As Interfaces.IMethodResult = Me.SaveRecord(False)
-							If mr.Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then Return mr
+							Dim mr As Torvovia.Interfaces.IMethodResult = Me.SaveRecord(False)
+							If mr.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Return mr
 						End If
 					Next
 				End With
@@ -609,8 +609,8 @@ Public Class InvoiceApproval
 	''' Only 0 ids and an EmptyDateValue approval date are rejected. An empty list means the
 	''' record passed, and each error is keyed by its column name.
 	''' </summary>
-	Public Overrides Function ValidateRecord() As List(Of Interfaces.IValidateRecordResult)
-		Dim errors As New List(Of Interfaces.IValidateRecordResult)
+	Public Overrides Function ValidateRecord() As List(Of Torvovia.Interfaces.IValidateRecordResult)
+		Dim errors As New List(Of Torvovia.Interfaces.IValidateRecordResult)
 
 		If Me.InvoiceTypeId = 0 Then errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Invoice Type must be specified."))
 		If Me.InvoiceId = 0 Then errors.Add(New ValidateRecordResult("InvoiceId", "Invoice must be specified."))
@@ -644,17 +644,17 @@ Public Class InvoiceApproval
 	''' <summary>
 	''' Only a boxed Integer 0 matches this check; a zero of another numeric type does not.
 	''' </summary>
-	Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As Interfaces.IMethodResult
+	Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As Torvovia.Interfaces.IMethodResult
 		If value.Equals(0) Then Return New MethodResult(MethodResultStatus.UserError, "Unable to delete " & Me.ClassNameAsWords & " & record where InvoiceApprovalId has not been specified.")
 
 		Select Case mSysArgs.ClientType
 			Case ISystemArguments.ClientTypeIndex.FreshWeb, ISystemArguments.ClientTypeIndex.FreshWin
 				Dim result As New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
-					If broadCastEvents Then Me.Broadcast(Interfaces.IObjectEvents.zalbeRexAction.ActionDelete, Me.ID)
-					result.Result = Interfaces.IMethodResult.MethodResultStatus.Success
+					If broadCastEvents Then Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.ActionDelete, Me.ID)
+					result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
 				Else
-					result.Result = Interfaces.IMethodResult.MethodResultStatus.ServerError
+					result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.ServerError
 				End If
 				Return result
 
@@ -689,7 +689,7 @@ Public Class InvoiceApproval
 
 					Me.RecordIsDeleted = True
 					Me.DeleteRecordAudit()
-					If broadCastEvents Then Me.Broadcast(Interfaces.IObjectEvents.zalbeRexAction.ActionDelete, value)
+					If broadCastEvents Then Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.ActionDelete, value)
 
 					Return New MethodResult(MethodResultStatus.Success)
 
@@ -708,7 +708,7 @@ Public Class InvoiceApproval
 		End Select
 	End Function
 
-	Public Overrides Function DeleteRecordOK(ByVal value As Object, ByVal ignoreWarnings As Boolean) As Interfaces.IMethodResult
+	Public Overrides Function DeleteRecordOK(ByVal value As Object, ByVal ignoreWarnings As Boolean) As Torvovia.Interfaces.IMethodResult
 		' The result starts as UserError with empty messages. The direct path has no rules of
 		' its own, so it always ends in Success.
 		Dim result As New MethodResult(MethodResultStatus.UserError)
@@ -716,9 +716,9 @@ Public Class InvoiceApproval
 		Select Case mSysArgs.ClientType
 			Case ISystemArguments.ClientTypeIndex.FreshWeb, ISystemArguments.ClientTypeIndex.FreshWin
 				If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, result.ErrorMessage, result.WarningMessage, ignoreWarnings) Then
-					result.Result = Interfaces.IMethodResult.MethodResultStatus.Success
+					result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
 				Else
-					result.Result = Interfaces.IMethodResult.MethodResultStatus.UserError
+					result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.UserError
 				End If
 				Return result
 
@@ -744,7 +744,7 @@ Public Class InvoiceApproval
 		End Select
 	End Function
 
-	Public Overrides Function DeleteRecordsByIds(ByVal ids() As Object, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean, ByVal allowEnforcedDelete As Boolean) As Interfaces.IMethodResult
+	Public Overrides Function DeleteRecordsByIds(ByVal ids() As Object, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean, ByVal allowEnforcedDelete As Boolean) As Torvovia.Interfaces.IMethodResult
 		Return MyBase.DeleteRecordsByIds(New InvoiceApproval(mSysArgs), ids, broadCastEvents, ignoreWarnings, allowEnforcedDelete)
 	End Function
 
@@ -752,12 +752,12 @@ Public Class InvoiceApproval
 	''' A new FilterArguments always carries the default DeletedDate parameter from its
 	''' constructor, so that parameter applies here too.
 	''' </summary>
-	Public Overrides Function DeleteAllRecords() As Interfaces.IMethodResult
+	Public Overrides Function DeleteAllRecords() As Torvovia.Interfaces.IMethodResult
 		Dim filters As New FilterArguments
 		Return DeleteRecordsByFilterArguments(filters, False, False)
 	End Function
 
-	Protected Overrides Function DeleteChildren(ByVal value As Object, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As Interfaces.IMethodResult
+	Protected Overrides Function DeleteChildren(ByVal value As Object, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As Torvovia.Interfaces.IMethodResult
 		Try
 			Return New MethodResult(MethodResultStatus.Success)
 
@@ -799,8 +799,8 @@ Public Class InvoiceApproval
 		If special.Length = 0 Then Exit Sub
 
 		Dim org As New InvoiceApproval(mSysArgs, Me.mDbTransaction)
-		Dim mr As Interfaces.IMethodResult = org.OpenRecord(value)
-		If mr.Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then Throw New InvalidOperationException(mr.ErrorMessage)
+		Dim mr As Torvovia.Interfaces.IMethodResult = org.OpenRecord(value)
+		If mr.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Throw New InvalidOperationException(mr.ErrorMessage)
 
 		' Children get a cutoff one minute before this record's deletion time. For example, a
 		' DeletedDate of 14:05 passes 14:04.
@@ -809,7 +809,7 @@ Public Class InvoiceApproval
 		' Going through the property also clears RecordIsDeleted on org before the save.
 		org.DeletedDate = Constants.EmptyDateValue
 		mr = org.SaveRecord()
-		If mr.Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then Throw New InvalidOperationException(mr.ErrorMessage)
+		If mr.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Throw New InvalidOperationException(mr.ErrorMessage)
 
 		ReActivateChildRecords(value, originalDeletedDate)
 	End Sub
@@ -823,7 +823,7 @@ Public Class InvoiceApproval
 	''' order is whatever the server returns. Each row becomes its own object on the same
 	''' transaction.
 	''' </summary>
-	Public Function ListByFilterArguments(ByVal filterArgs As Interfaces.IFilterArguments) As List(Of InvoiceApproval)
+	Public Function ListByFilterArguments(ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As List(Of InvoiceApproval)
 		Dim datList As New List(Of InvoiceApproval)
 
 		Dim listSql As String = "SELECT  InvoiceApprovalId, InvoiceTypeId, InvoiceId, AppUserId, DateApproved, DeletedDate, CreatedDateTime, ConcurTimeStamp FROM [dbo].[InvoiceApproval]"
@@ -852,7 +852,7 @@ Public Class InvoiceApproval
 	''' Always queries SQL directly, whatever the ClientType. AsQueryable over an array means
 	''' any further LINQ runs in memory, not in SQL.
 	''' </summary>
-	Private Function InvoiceApprovals(ByVal filterArgs As Interfaces.IFilterArguments) As IQueryable(Of InvoiceApproval)
+	Private Function InvoiceApprovals(ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As IQueryable(Of InvoiceApproval)
 		Dim datList As New List(Of InvoiceApproval)
 
 		Dim listSql As String = "SELECT  InvoiceApprovalId, InvoiceTypeId, InvoiceId, AppUserId, DateApproved, DeletedDate, CreatedDateTime, ConcurTimeStamp FROM [dbo].[InvoiceApproval]"
@@ -880,7 +880,7 @@ Public Class InvoiceApproval
 	''' Only an empty OptionalStringArgument is handled; any other value throws
 	''' NotImplementedException.
 	''' </summary>
-	Public Overrides Function ListAsDataTable(ByVal filterArgs As Interfaces.IFilterArguments) As System.Data.DataTable
+	Public Overrides Function ListAsDataTable(ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As System.Data.DataTable
 		Select Case mSysArgs.ClientType
 			Case ISystemArguments.ClientTypeIndex.FreshWeb, ISystemArguments.ClientTypeIndex.FreshWin
 				Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
@@ -914,7 +914,7 @@ Public Class InvoiceApproval
 	''' The LEFT OUTER JOIN keeps approvals with no matching InvoiceType; their description
 	''' comes back NULL.
 	''' </summary>
-	Public Overrides Function FetchListForComboControl(ByVal filterArgs As Interfaces.IFilterArguments) As System.Data.DataTable
+	Public Overrides Function FetchListForComboControl(ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As System.Data.DataTable
 		Dim fetchSql, fetchSqlOrderBy, fetchSqlGroupBy, whereSql As String
 
 		Select Case filterArgs.OptionalStringArgument
@@ -952,7 +952,7 @@ Public Class InvoiceApproval
 		Return Torvovia.Core.Data.IsRecordUniqueInDataTable(datTable, row, Exceptions)
 	End Function
 
-	Public Overrides Function FetchList(ByVal filterArgs As Interfaces.IFilterArguments) As Object
+	Public Overrides Function FetchList(ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As Object
 		Dim orderBySql As String = String.Empty
 		Return FetchList(filterArgs, orderBySql)
 	End Function
@@ -962,7 +962,7 @@ Public Class InvoiceApproval
 	''' filter is replaced by a new FilterArguments, which brings the default DeletedDate
 	''' parameter.
 	''' </summary>
-	Public Overrides Function FetchList(ByVal filterArgs As Interfaces.IFilterArguments, ByVal orderBySql As String) As Object
+	Public Overrides Function FetchList(ByVal filterArgs As Torvovia.Interfaces.IFilterArguments, ByVal orderBySql As String) As Object
 		If filterArgs Is Nothing Then
 			filterArgs = New FilterArguments
 		End If
@@ -1047,7 +1047,7 @@ Public Class InvoiceApproval
 		Return ListAsInvoiceApprovals(Nothing)
 	End Function
 
-	Private Function ListAsInvoiceApprovals(ByVal filterArgs As Interfaces.IFilterArguments) As List(Of InvoiceApproval)
+	Private Function ListAsInvoiceApprovals(ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As List(Of InvoiceApproval)
 		Dim datList As New List(Of InvoiceApproval)
 
 		Dim listSql As String = "SELECT  InvoiceApprovalId, InvoiceTypeId, InvoiceId, AppUserId, DateApproved, DeletedDate, CreatedDateTime, ConcurTimeStamp FROM [dbo].[InvoiceApproval]"
@@ -1071,7 +1071,7 @@ Public Class InvoiceApproval
 	''' <summary>
 	''' CType throws if the property-limited fetch returns anything other than a DataTable.
 	''' </summary>
-	Public Function ListAsInvoiceApprovalsWithProperties(ByVal filterArgs As Interfaces.IFilterArguments, ByVal propertyList As System.Collections.Generic.IEnumerable(Of String)) As List(Of InvoiceApproval)
+	Public Function ListAsInvoiceApprovalsWithProperties(ByVal filterArgs As Torvovia.Interfaces.IFilterArguments, ByVal propertyList As System.Collections.Generic.IEnumerable(Of String)) As List(Of InvoiceApproval)
 		Dim datList As New List(Of InvoiceApproval)
 		Dim datTable As DataTable = CType(MyBase.FetchListWithProperties(filterArgs, propertyList), DataTable)
 		Dim dataRow As DataRow, oInvoiceApproval As InvoiceApproval
@@ -1201,7 +1201,7 @@ Public Class InvoiceApproval
 	Public Sub New()
 	End Sub
 
-	Public Sub New(ByVal sysArgs As Interfaces.ISystemArguments)
+	Public Sub New(ByVal sysArgs As Torvovia.Interfaces.ISystemArguments)
 		MyBase.New(sysArgs)
 	End Sub
 
@@ -1209,11 +1209,11 @@ Public Class InvoiceApproval
 		MyBase.New(transaction)
 	End Sub
 
-	Public Sub New(ByVal sysArgs As Interfaces.ISystemArguments, ByVal transaction As System.Data.Common.DbTransaction)
+	Public Sub New(ByVal sysArgs As Torvovia.Interfaces.ISystemArguments, ByVal transaction As System.Data.Common.DbTransaction)
 		MyBase.New(sysArgs, transaction)
 	End Sub
 
-	Protected Overrides Sub NewCommon(ByVal sysArgs As Interfaces.ISystemArguments, ByVal transaction As System.Data.Common.DbTransaction)
+	Protected Overrides Sub NewCommon(ByVal sysArgs As Torvovia.Interfaces.ISystemArguments, ByVal transaction As System.Data.Common.DbTransaction)
 		MyBase.NewCommon(sysArgs, transaction)
 		Me.ClassNameAsWords = ClassNameToText
 		Me.UsesDeletedDate = True

@@ -905,7 +905,7 @@ Public Class InwardsBinLine
                     ' An SqlException with this ErrorCode is reported through
                     ' CreateForeignKeyConstraintErrorMessage. Every other exception gives the
                     ' generic delete message.
-                    If TypeOf ex Is Data.SqlClient.SqlException AndAlso CType(ex, Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is Global.System.Data.SqlClient.SqlException AndAlso CType(ex, Global.System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting '" & "Inwards Bin Line" & "' Record: " & ex.Message, ex)
@@ -1053,7 +1053,7 @@ Public Class InwardsBinLine
     ''' </summary>
     Private Function InwardsBinLines(filterArgs As IFilterArguments) As IQueryable(Of InwardsBinLine)
         Dim List As New List(Of InwardsBinLine)
-        Dim mDatTable As Data.DataTable
+        Dim mDatTable As Global.System.Data.DataTable
         Dim mInwardsBinLine As InwardsBinLine
         Const SQL As String = "SELECT " &
                 " InwardsBinLineId," &
@@ -1074,7 +1074,7 @@ Public Class InwardsBinLine
         Using dbCommand = CreateCommand(mDb, mDbTransaction, filterArgs, SQL, OrderBy)
             mDatTable = ExecuteDataTable(mSysArgs, mDbTransaction, dbCommand)
         End Using
-        For Each mDatRow As Data.DataRow In mDatTable.Rows
+        For Each mDatRow As Global.System.Data.DataRow In mDatTable.Rows
             mInwardsBinLine = New InwardsBinLine(mSysArgs, mDbTransaction)
             mInwardsBinLine.OpenRecordByDataRow(mDatRow)
             List.Add(mInwardsBinLine)
@@ -1082,14 +1082,14 @@ Public Class InwardsBinLine
         Return List.ToArray.AsQueryable
     End Function
 
-    Public Overrides Function ListAsDataTable() As Data.DataTable
+    Public Overrides Function ListAsDataTable() As Global.System.Data.DataTable
         Return ListAsDataTable(New InwardsBinLine.FilterArguments)
     End Function
     ''' <summary>
     ''' The provider path ignores LIST_SQL. Only an empty OptionalStringArgument is accepted, and
     ''' any other value throws SystemException.
     ''' </summary>
-    Public Overrides Function ListAsDataTable(filterArgs As IFilterArguments) As Data.DataTable
+    Public Overrides Function ListAsDataTable(filterArgs As IFilterArguments) As Global.System.Data.DataTable
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.Hybrid, ISystemArguments.ClientTypeIndex.SqlServer
                 Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
@@ -1250,7 +1250,7 @@ Public Class InwardsBinLine
     End Function
     Private Function ListAsInwardsBinLines(filterArgs As IFilterArguments) As List(Of InwardsBinLine)
         Dim List As New List(Of InwardsBinLine)
-        Dim mDatTable As Data.DataTable
+        Dim mDatTable As Global.System.Data.DataTable
         Dim mInwardsBinLine As InwardsBinLine
         Const SQL As String = "SELECT " &
                 " InwardsBinLineId," &
@@ -1270,7 +1270,7 @@ Public Class InwardsBinLine
         Using dbCommand = CreateCommand(mDb, mDbTransaction, filterArgs, SQL, OrderBy)
             mDatTable = ExecuteDataTable(mSysArgs, mDbTransaction, dbCommand)
         End Using
-        For Each mDatRow As Data.DataRow In mDatTable.Rows
+        For Each mDatRow As Global.System.Data.DataRow In mDatTable.Rows
             mInwardsBinLine = New InwardsBinLine(mSysArgs, mDbTransaction)
             mInwardsBinLine.OpenRecordByDataRow(mDatRow)
             List.Add(mInwardsBinLine)
@@ -1289,7 +1289,7 @@ Public Class InwardsBinLine
         Return InwardsBinLines(filterArgs:=FilterArgs)
     End Function
 
-    Public Function ListAsDataTableByInwardsBinId(value As Integer, deletedDate As Date) As Data.DataTable
+    Public Function ListAsDataTableByInwardsBinId(value As Integer, deletedDate As Date) As Global.System.Data.DataTable
         Dim FilterArgs As New InwardsBinLine.FilterArguments
         FilterArgs.DeletedDate(">=") = deletedDate
         FilterArgs.InwardsBinId("=") = value
@@ -1302,7 +1302,7 @@ Public Class InwardsBinLine
         Return ListAsInwardsBinLines(filterArgs:=FilterArgs)
     End Function
 
-    Public Function FetchListForComboControlByInwardsBinId(value As Integer, deletedDate As Date) As Data.DataTable
+    Public Function FetchListForComboControlByInwardsBinId(value As Integer, deletedDate As Date) As Global.System.Data.DataTable
         Dim FilterArgs As New InwardsBinLine.FilterArguments
         FilterArgs.DeletedDate(">=") = deletedDate
         FilterArgs.InwardsBinId("=") = value
@@ -1316,7 +1316,7 @@ Public Class InwardsBinLine
         Return InwardsBinLines(filterArgs:=FilterArgs)
     End Function
 
-    Public Function ListAsDataTableByProductId(value As Integer, deletedDate As Date) As Data.DataTable
+    Public Function ListAsDataTableByProductId(value As Integer, deletedDate As Date) As Global.System.Data.DataTable
         Dim FilterArgs As New InwardsBinLine.FilterArguments
         FilterArgs.DeletedDate(">=") = deletedDate
         FilterArgs.ProductId("=") = value
@@ -1329,7 +1329,7 @@ Public Class InwardsBinLine
         Return ListAsInwardsBinLines(filterArgs:=FilterArgs)
     End Function
 
-    Public Function FetchListForComboControlByProductId(value As Integer, deletedDate As Date) As Data.DataTable
+    Public Function FetchListForComboControlByProductId(value As Integer, deletedDate As Date) As Global.System.Data.DataTable
         Dim FilterArgs As New InwardsBinLine.FilterArguments
         FilterArgs.DeletedDate(">=") = deletedDate
         FilterArgs.ProductId("=") = value
@@ -1343,7 +1343,7 @@ Public Class InwardsBinLine
         Return InwardsBinLines(filterArgs:=FilterArgs)
     End Function
 
-    Public Function ListAsDataTableByPlantingId(value As Integer, deletedDate As Date) As Data.DataTable
+    Public Function ListAsDataTableByPlantingId(value As Integer, deletedDate As Date) As Global.System.Data.DataTable
         Dim FilterArgs As New InwardsBinLine.FilterArguments
         FilterArgs.DeletedDate(">=") = deletedDate
         FilterArgs.PlantingId("=") = value
@@ -1356,7 +1356,7 @@ Public Class InwardsBinLine
         Return ListAsInwardsBinLines(filterArgs:=FilterArgs)
     End Function
 
-    Public Function FetchListForComboControlByPlantingId(value As Integer, deletedDate As Date) As Data.DataTable
+    Public Function FetchListForComboControlByPlantingId(value As Integer, deletedDate As Date) As Global.System.Data.DataTable
         Dim FilterArgs As New InwardsBinLine.FilterArguments
         FilterArgs.DeletedDate(">=") = deletedDate
         FilterArgs.PlantingId("=") = value
@@ -1370,7 +1370,7 @@ Public Class InwardsBinLine
         Return InwardsBinLines(filterArgs:=FilterArgs)
     End Function
 
-    Public Function ListAsDataTableByProductStatusId(value As Integer, deletedDate As Date) As Data.DataTable
+    Public Function ListAsDataTableByProductStatusId(value As Integer, deletedDate As Date) As Global.System.Data.DataTable
         Dim FilterArgs As New InwardsBinLine.FilterArguments
         FilterArgs.DeletedDate(">=") = deletedDate
         FilterArgs.ProductStatusId("=") = value
@@ -1383,7 +1383,7 @@ Public Class InwardsBinLine
         Return ListAsInwardsBinLines(filterArgs:=FilterArgs)
     End Function
 
-    Public Function FetchListForComboControlByProductStatusId(value As Integer, deletedDate As Date) As Data.DataTable
+    Public Function FetchListForComboControlByProductStatusId(value As Integer, deletedDate As Date) As Global.System.Data.DataTable
         Dim FilterArgs As New InwardsBinLine.FilterArguments
         FilterArgs.DeletedDate(">=") = deletedDate
         FilterArgs.ProductStatusId("=") = value
@@ -1397,7 +1397,7 @@ Public Class InwardsBinLine
         Return InwardsBinLines(filterArgs:=FilterArgs)
     End Function
 
-    Public Function ListAsDataTableByPackrunId(value As Integer, deletedDate As Date) As Data.DataTable
+    Public Function ListAsDataTableByPackrunId(value As Integer, deletedDate As Date) As Global.System.Data.DataTable
         Dim FilterArgs As New InwardsBinLine.FilterArguments
         FilterArgs.DeletedDate(">=") = deletedDate
         FilterArgs.PackrunId("=") = value
@@ -1410,7 +1410,7 @@ Public Class InwardsBinLine
         Return ListAsInwardsBinLines(filterArgs:=FilterArgs)
     End Function
 
-    Public Function FetchListForComboControlByPackrunId(value As Integer, deletedDate As Date) As Data.DataTable
+    Public Function FetchListForComboControlByPackrunId(value As Integer, deletedDate As Date) As Global.System.Data.DataTable
         Dim FilterArgs As New InwardsBinLine.FilterArguments
         FilterArgs.DeletedDate(">=") = deletedDate
         FilterArgs.PackrunId("=") = value
@@ -1426,7 +1426,7 @@ Public Class InwardsBinLine
         Return InwardsBinLines(filterArgs:=FilterArgs)
     End Function
 
-    Public Function ListAsDataTableByDeletedDate(value As Date) As Data.DataTable
+    Public Function ListAsDataTableByDeletedDate(value As Date) As Global.System.Data.DataTable
         Dim FilterArgs As New InwardsBinLine.FilterArguments
         FilterArgs.DeletedDate(">=") = value
         Return ListAsDataTable(filterArgs:=FilterArgs)
@@ -1437,7 +1437,7 @@ Public Class InwardsBinLine
         Return ListAsInwardsBinLines(filterArgs:=FilterArgs)
     End Function
 
-    Public Function FetchListForComboControlByDeletedDate(value As Date) As Data.DataTable
+    Public Function FetchListForComboControlByDeletedDate(value As Date) As Global.System.Data.DataTable
         Dim FilterArgs As New InwardsBinLine.FilterArguments
         FilterArgs.DeletedDate(">=") = value
         Return FetchListForComboControl(filterArgs:=FilterArgs)
@@ -1498,16 +1498,16 @@ Public Class InwardsBinLine
     Public Sub New(ByVal sysArgs As ISystemArguments)
         MyBase.New(sysArgs)
     End Sub
-    Public Sub New(ByVal transaction As Data.Common.DbTransaction)
+    Public Sub New(ByVal transaction As Global.System.Data.Common.DbTransaction)
         MyBase.New(transaction)
     End Sub
-    Public Sub New(ByVal sysArgs As ISystemArguments, ByVal transaction As Data.Common.DbTransaction)
+    Public Sub New(ByVal sysArgs As ISystemArguments, ByVal transaction As Global.System.Data.Common.DbTransaction)
         MyBase.New(sysArgs, transaction)
     End Sub
     ''' <summary>
     ''' ClassNameAsWords feeds the error messages built in this class.
     ''' </summary>
-    Protected Overrides Sub NewCommon(ByVal sysArgs As ISystemArguments, ByVal transaction As Data.Common.DbTransaction)
+    Protected Overrides Sub NewCommon(ByVal sysArgs As ISystemArguments, ByVal transaction As Global.System.Data.Common.DbTransaction)
         MyBase.NewCommon(sysArgs, transaction)
         ' Any specific code not shared with MyBase.Renew goes here
         ClassNameAsWords = ClassNameToText

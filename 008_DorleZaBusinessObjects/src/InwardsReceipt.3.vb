@@ -204,7 +204,7 @@ Partial Public Class InwardsReceipt
     Dim methodResult As IMethodResult
 
     Select Case mSysArgs.ClientType
-      Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.WebServiceClient
+      Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.WebServiceClient
 
         methodResult = New MethodResult
         ' A failure from the provider comes back as a warning, not an error, so the caller can
@@ -274,7 +274,7 @@ Partial Public Class InwardsReceipt
     Dim retMethodResult = New MethodResult(IMethodResult.MethodResultStatus.ErrorMessage)
 
     Select Case mSysArgs.ClientType
-      Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.WebServiceClient
+      Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.WebServiceClient
 
         If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, retMethodResult.ErrorMessage, retMethodResult.WarningMessage, ignoreWarnings) Then
           retMethodResult.Result = IMethodResult.MethodResultStatus.OK

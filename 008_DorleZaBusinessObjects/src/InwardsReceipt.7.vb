@@ -298,7 +298,7 @@ Facility ON InwardsReceipt.DestinationFacilityId = Facility.FacilityId"
   ''' <summary>
   ''' Returns a list for a combo control
   ''' </summary>
-  Public Function FetchListForComboControl(filterArgs As IFilterArguments, externalRef As Boolean, receiptedDate As Boolean) As DataTable
+  Public Overloads Function FetchListForComboControl(filterArgs As IFilterArguments, externalRef As Boolean, receiptedDate As Boolean) As DataTable
     Dim sqlText As String 'the straight select statement
     Dim sqlWhere As String 'the where clause
     Dim sqlSort As String 'the order the result set is to be sorted by

@@ -94,7 +94,7 @@ Public Class InwardsReceiptImporter
     Private _fileDataSet As DataSet
     Private _fileName As String
     Private _inwardsReceipt As InwardsReceipt
-    Private _dbTrans As Data.Common.DbTransaction
+    Private _dbTrans As Global.System.Data.Common.DbTransaction
     Private Const SheetName As String = "ZSHIP_CM"
     Private _importFileFormatId As Integer
     Private _productDataToFix As DataSet

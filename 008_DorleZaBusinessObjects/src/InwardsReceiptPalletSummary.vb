@@ -395,10 +395,10 @@ RadPropertyKey(InwardsReceiptPalletSummary.TABLE_NAME, "PalletTypeId"),
             zalbeRexAction = IObjectEvents.zalbeRexAction.Update
         End If
 
-        ' Windows and WebService clients save through DalvaVanProvider. Validation, concurrency and
+        ' WCF and WebService clients save through DalvaVanProvider. Validation, concurrency and
         ' auditing are then left to the provider, and ID is broadcast only on success.
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, _
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, _
                 ISystemArguments.ClientTypeIndex.WebService
                 Dim myMthResult As New MethodResult
                 With mSysArgs.DalvaVanProvider
@@ -414,7 +414,7 @@ RadPropertyKey(InwardsReceiptPalletSummary.TABLE_NAME, "PalletTypeId"),
 
             Case Else
 
-                ' This is the local database path. Windows and WebService clients return above
+                ' This is the local database path. WCF and WebService clients return above
                 ' through DalvaVanProvider and never reach the SQL below.
                 ReOpenRequired = False
                 Dim errors As List(Of IValidateRecordResult)
@@ -479,7 +479,7 @@ RadPropertyKey(InwardsReceiptPalletSummary.TABLE_NAME, "PalletTypeId"),
 
         ' Remote clients hand the checked and unchecked lists to the provider in a single call.
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.WebService
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.WebService
                 Dim myMthResult As New MethodResult
                 With mSysArgs.DalvaVanProvider
                     If .SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, myMthResult.ErrorMessage) Then
@@ -639,7 +639,7 @@ RadPropertyKey(InwardsReceiptPalletSummary.TABLE_NAME, "PalletTypeId"),
         End If
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.WebService
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.WebService
                 Dim myMthResult As New MethodResult
                 With mSysArgs.DalvaVanProvider
                     ' For remote clients EnforceDelete is passed through to the provider, and ID
@@ -712,7 +712,7 @@ RadPropertyKey(InwardsReceiptPalletSummary.TABLE_NAME, "PalletTypeId"),
         Dim mr As New MethodResult(IMethodResult.MethodResultStatus.Failure)
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.WebService
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.WebService
                 With mSysArgs.DalvaVanProvider
                     If .DeleteRecordOK(Me, value, mr.ErrorMessage, mr.WarningMessage, ignoreWarnings) Then
                         mr.Result = IMethodResult.MethodResultStatus.Success
@@ -873,7 +873,7 @@ RadPropertyKey(InwardsReceiptPalletSummary.TABLE_NAME, "PalletTypeId"),
         Dim orderSql As String
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.WebService, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.WebService, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 ' Remote client types return the provider's table, and the local SQL below is
                 ' never built.
                 Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
@@ -1029,7 +1029,7 @@ RadPropertyKey(InwardsReceiptPalletSummary.TABLE_NAME, "PalletTypeId"),
     Public Overrides Function FetchDataSet(ByVal fetchName As String, ByVal filterArgs As IFilterArguments) As System.Data.DataSet
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.WebService, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.WebService, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 FetchDataSet = mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
             Case Else
                 ' Locally no fetch names are supported, so every call throws. Data sets come only
@@ -1045,7 +1045,7 @@ RadPropertyKey(InwardsReceiptPalletSummary.TABLE_NAME, "PalletTypeId"),
     Public Overrides Function PerformGenericOperation( _
             ByVal methodName As String, ByVal szData As String, ByRef errmsg As String) As Boolean
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.WebService, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.WebService, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
             Case Else
                 ' Locally no generic operation is supported: the call returns False with errmsg
@@ -1061,7 +1061,7 @@ RadPropertyKey(InwardsReceiptPalletSummary.TABLE_NAME, "PalletTypeId"),
     Public Overrides Function PerformGenericOperation(ByVal fetchName As String, ByVal dsData As DataSet, ByRef errMsg As String) As Boolean
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.WebService, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.WebService, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
             Case Else
                 ' As above, every local call returns False with errMsg naming the unsupported

@@ -6,14 +6,6 @@ Partial Public Class ReportDataFactory
     Partial Public Class InwardsReceiptReportCriteriaArguments
         Inherits FilterArguments
 
-        Public WriteOnly Property OrderDate(Optional ByVal arithOperator As String = "=") As DateTime
-            Set(ByVal value As DateTime)
-                ' The description uses Convert.ToString, which formats the date with the current
-                ' culture and includes the time. The range setters use ToShortDateString instead.
-                SetFilter(ViewTableName, "OrderDate", DbType.DateTime, value, arithOperator, "Order Date " & arithOperator & " " & Convert.ToString(value), "OrderDate")
-            End Set
-        End Property
-
         ''' <summary>
         ''' True when the order date filter was set as a dynamic parameter rather than as a fixed
         ''' value. Use this before reading the fixed date properties, which do not report dynamic
@@ -686,17 +678,19 @@ Partial Public Class ReportDataFactory
         End Property
 
         ''' <summary>
-        ''' This is the only way to set the booking reference filter, because the BookingRefNo
-        ''' property has no setter.
+        ''' Sets the booking reference filter with a description.
         ''' </summary>
         Public Sub SetBookingRefNo(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")
             SetFilter(ViewTableName, "BookingRefNo", DbType.String, value, arithOperator, "Booking Ref No" & arithOperator & " " & description, "BookingRefNo")
         End Sub
 
-        Public ReadOnly Property BookingRefNo(Optional arithOperator As String = "=") As String
+        Public Property BookingRefNo(Optional arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(ViewTableName, "BookingRefNo", String.Empty)
             End Get
+            Set(ByVal value As String)
+                SetFilter(ViewTableName, "BookingRefNo", DbType.String, value, arithOperator, "Booking Ref No " & arithOperator & " " + Convert.ToString(value), "BookingRefNo")
+            End Set
         End Property
 
 

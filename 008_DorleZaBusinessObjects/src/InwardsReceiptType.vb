@@ -380,11 +380,11 @@ Public Class InwardsReceiptType
       objectEvent = Torvovia.Interfaces.IObjectEvents.zalbeRexAction.zalbeRexActionUpdate
     End If
 
-    ' Windows and CF clients hand the save to DalvaVanProvider. Every other client type validates
+    ' WCF and CF clients hand the save to DalvaVanProvider. Every other client type validates
     ' and writes to the database here.
     Select Case Me.mSysArgs.ClientType
 
-      Case ISystemArguments.ClientTypeIndex.Windows, _
+      Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, _
            ISystemArguments.ClientTypeIndex.CF
 
         ' iwe instruct the data provider to save itself
@@ -476,7 +476,7 @@ Public Class InwardsReceiptType
 
     Select Case Me.mSysArgs.ClientType
 
-      Case ISystemArguments.ClientTypeIndex.Windows, _
+      Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, _
            ISystemArguments.ClientTypeIndex.CF
 
         ' iwe instruct the data provider to save itself
@@ -687,7 +687,7 @@ Public Class InwardsReceiptType
 
     Select Case Me.mSysArgs.ClientType
 
-      Case ISystemArguments.ClientTypeIndex.Windows, _
+      Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, _
            ISystemArguments.ClientTypeIndex.CF
 
         ' iwe instruct the data provider to save itself
@@ -772,7 +772,7 @@ Public Class InwardsReceiptType
 
     Select Case Me.mSysArgs.ClientType
 
-      Case ISystemArguments.ClientTypeIndex.Windows, _
+      Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, _
            ISystemArguments.ClientTypeIndex.CF
 
         ' iwe instruct the data provider to save itself
@@ -937,7 +937,7 @@ Public Class InwardsReceiptType
 
     Select Case Me.mSysArgs.ClientType
 
-      Case ISystemArguments.ClientTypeIndex.Windows, _
+      Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, _
            ISystemArguments.ClientTypeIndex.CF
 
         Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
@@ -1045,7 +1045,7 @@ Public Class InwardsReceiptType
 
     Select Case Me.mSysArgs.ClientType
 
-      Case ISystemArguments.ClientTypeIndex.Windows, _
+      Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, _
            ISystemArguments.ClientTypeIndex.CF
 
         Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
@@ -1063,14 +1063,14 @@ Public Class InwardsReceiptType
   End Function
 
   ''' <summary>
-  ''' Only Windows and CF clients support generic operations. For any other client every name
+  ''' Only WCF and CF clients support generic operations. For any other client every name
   ''' fails, with errmsg set.
   ''' </summary>
   Public Overrides Function PerformGenericOperation(ByVal methodName As String, ByVal szData As String, ByRef errmsg As String) As Boolean
 
     Select Case Me.mSysArgs.ClientType
 
-      Case ISystemArguments.ClientTypeIndex.Windows, _
+      Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, _
            ISystemArguments.ClientTypeIndex.CF
 
         Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
@@ -1091,7 +1091,7 @@ Public Class InwardsReceiptType
 
     Select Case Me.mSysArgs.ClientType
 
-      Case ISystemArguments.ClientTypeIndex.Windows, _
+      Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, _
            ISystemArguments.ClientTypeIndex.CF
 
         Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)

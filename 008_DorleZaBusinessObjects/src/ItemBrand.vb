@@ -15,8 +15,8 @@ Imports System.Text
 Imports System.ComponentModel
 Imports System.ComponentModel.DataAnnotations
 Imports System.Runtime.Serialization
-Imports Torvovia.Interfaces.IObjectEvents
-Imports Torvovia.Interfaces.IMethodResult
+Imports zalbeRexAction = Torvovia.Interfaces.IObjectEvents.zalbeRexAction
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 Imports System.Data.Common
 Imports System.Data.SqlClient
 Imports DorleZa.Interfaces

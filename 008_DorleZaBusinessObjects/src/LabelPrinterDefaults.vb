@@ -6,7 +6,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 Imports DorleZa.Interfaces
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 
 ''' <summary>
 ''' This is one row of LabelPrinterDefaults held in mDataRow. Each data method either delegates to

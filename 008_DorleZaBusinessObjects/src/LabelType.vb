@@ -479,7 +479,7 @@ Public Class LabelType
    ''' A fresh instance supplies a row with this class's column schema. The base then copies
    ''' FieldNames into it.
    ''' </summary>
-   Public Overrides Sub InitDataRow(ByRef dataRow As Data.DataRow)
+   Public Overrides Sub InitDataRow(ByRef dataRow As Global.System.Data.DataRow)
      Dim dr As DataRow
      Dim myLabelType As New LabelType(mSysArgs, mDbTransaction)
 
@@ -781,7 +781,7 @@ Public Class LabelType
      ' The command is cast to SqlCommand, so this path only works against SQL Server. On insert
      ' the timestamp is output-only. On update it also carries the loaded value that the WHERE
      ' clause matches.
-     Dim prmTimeStamp As Data.SqlClient.SqlParameter = CType(myDbCommand, Data.SqlClient.SqlCommand).Parameters.Add("@ConcurTimeStamp", SqlDbType.Binary, 14)
+     Dim prmTimeStamp As Global.System.Data.SqlClient.SqlParameter = CType(myDbCommand, Global.System.Data.SqlClient.SqlCommand).Parameters.Add("@ConcurTimeStamp", SqlDbType.Binary, 14)
 
      If bIsInsert Then
        prmTimeStamp.Direction = ParameterDirection.Output
@@ -923,10 +923,10 @@ Public Class LabelType
 
          Catch ex As Exception
 
-           If TypeOf ex Is Data.SqlClient.SqlException Then
+           If TypeOf ex Is Global.System.Data.SqlClient.SqlException Then
              ' Only this SqlException error code is reported through the foreign-key message.
              ' Every other exception gets the generic delete message.
-             If CType(ex, Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+             If CType(ex, Global.System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
                Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
              End If
            End If

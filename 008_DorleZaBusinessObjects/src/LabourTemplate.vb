@@ -1,7 +1,7 @@
 Imports Torvovia.Core
 Imports Torvovia.Core.Data
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IObjectEvents
+Imports zalbeRexAction = Torvovia.Interfaces.IObjectEvents.zalbeRexAction
 Imports System.Runtime.Serialization
 Imports Microsoft.Practices.EnterpriseLibrary
 Imports Microsoft.Practices.EnterpriseLibrary.Common

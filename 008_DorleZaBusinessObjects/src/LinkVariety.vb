@@ -18,9 +18,7 @@ Imports Torvovia.Core.CoreApplication
 Imports Microsoft.Practices.EnterpriseLibrary.Data
 
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
-Imports Torvovia.Interfaces.IValidateRecordResult
-Imports Torvovia.Interfaces.IFilterArguments
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 
 
 <DataContract> Public Class LinkVariety

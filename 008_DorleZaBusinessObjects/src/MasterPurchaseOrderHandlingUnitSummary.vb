@@ -920,7 +920,7 @@ Public Class MasterPurchaseOrderHandlingUnitSummary
     ''' Each row becomes its own object with its own DataRow. AsQueryable wraps the in-memory array,
     ''' so LINQ applied to the result runs in memory, not in SQL.
     ''' </summary>
-    Public Function MasterPurchaseOrderHandlingUnitSummarys() As IQueryable(Of MasterPurchaseOrderHandlingUnitSummary)
+    Public Overloads Function MasterPurchaseOrderHandlingUnitSummarys() As IQueryable(Of MasterPurchaseOrderHandlingUnitSummary)
         Return MasterPurchaseOrderHandlingUnitSummarys(New FilterArguments)
     End Function
 
@@ -1109,7 +1109,7 @@ Public Class MasterPurchaseOrderHandlingUnitSummary
         End Select
     End Function
 
-    Public Function ListAsMasterPurchaseOrderHandlingUnitSummarys() As List(Of MasterPurchaseOrderHandlingUnitSummary)
+    Public Overloads Function ListAsMasterPurchaseOrderHandlingUnitSummarys() As List(Of MasterPurchaseOrderHandlingUnitSummary)
         Return ListAsMasterPurchaseOrderHandlingUnitSummarys(Nothing)
     End Function
 

@@ -602,7 +602,7 @@ Public Class MobileEntitySyncResult
         Return sqlCommand
     End Function
 
-    Protected Overrides Sub SaveRecordDbCommandCreateAddParameters(ByRef myDb As Database, myDbCommand As Data.Common.DbCommand, bIsInsert As Boolean)
+    Protected Overrides Sub SaveRecordDbCommandCreateAddParameters(ByRef myDb As Database, myDbCommand As Global.System.Data.Common.DbCommand, bIsInsert As Boolean)
 
         myDb.AddInParameter(myDbCommand, DISPLAY_FIELDNAME, DbType.Int32, Me.MobileEntityTypeId)
         myDb.AddInParameter(myDbCommand, "MobileSyncGuid", DbType.Guid, Me.MobileSyncGuid)

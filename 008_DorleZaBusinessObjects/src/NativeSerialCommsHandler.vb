@@ -1,5 +1,5 @@
 Imports DorleZa.Interfaces
-Imports DorleZa.Interfaces.IHardwarePeripheralCommsHandler
+Imports DataReceivedEventArgs = DorleZa.Interfaces.IHardwarePeripheralCommsHandler.DataReceivedEventArgs
 Imports System.Diagnostics.CodeAnalysis
 Imports System.Net.Sockets
 
@@ -53,7 +53,7 @@ Public Class NativeSerialCommsHandler
 
   End Function
   Public Property Config As Interfaces.IHardwarePeripheralCommsHandler.ConnectionSettings _
-    Implements IHardwarePeripheralCommsHandler.ConnectionSettings
+    Implements IHardwarePeripheralCommsHandler.Config
 
 #End Region
 

@@ -6,7 +6,7 @@ Imports System.ComponentModel.DataAnnotations
 Imports DorleZa.DapperObjects
 Imports Z.BulkOperations
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 Imports Torvovia.Core
 Imports DorleZa.Interfaces
 Imports System.Text

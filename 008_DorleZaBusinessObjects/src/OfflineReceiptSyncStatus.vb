@@ -1055,7 +1055,7 @@ Public Class OfflineReceiptSyncStatus
             End Set
         End Property
 
-        <RadProperty(TABLE_NAME, DISPLAY_FIELDNAME)>
+        <RadPropertyKey(TABLE_NAME, DISPLAY_FIELDNAME)>
         Public Overloads Property OfflineReceiptSyncStatusDescription(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(TABLE_NAME, DISPLAY_FIELDNAME, "")
@@ -1065,7 +1065,7 @@ Public Class OfflineReceiptSyncStatus
             End Set
 
         End Property
-        <RadProperty(TABLE_NAME, "DeletedDate")>
+        <RadPropertyKey(TABLE_NAME, "DeletedDate")>
         Public Overloads Property DeletedDate(Optional arithOperator As String = "=") As Date
             Get
                 Return GetFilterValue(Of Date)(TABLE_NAME, "DeletedDate", Nothing)
@@ -1078,7 +1078,7 @@ Public Class OfflineReceiptSyncStatus
             SetDateRange(TABLE_NAME, "DeletedDate", fromDate, toDate)
         End Sub
 
-        <RadProperty(TABLE_NAME, "CreatedDateTime")>
+        <RadPropertyKey(TABLE_NAME, "CreatedDateTime")>
         Public Overloads Property CreatedDateTime(Optional arithOperator As String = "=") As Date
             Get
                 Return GetFilterValue(Of Date)(TABLE_NAME, "CreatedDateTime", Nothing)
@@ -1091,7 +1091,7 @@ Public Class OfflineReceiptSyncStatus
             SetDateRange(TABLE_NAME, "CreatedDateTime", fromDate, toDate)
         End Sub
 
-        <RadProperty(TABLE_NAME, "ConcurTimeStamp")>
+        <RadPropertyKey(TABLE_NAME, "ConcurTimeStamp")>
         Public Overloads Property ConcurTimeStamp(Optional arithOperator As String = "=") As Byte()
             Get
                 Return GetFilterValue(Of Byte())(TABLE_NAME, "ConcurTimeStamp", Nothing)

@@ -1838,7 +1838,7 @@ Public Class OnlineBankingCode
     '''   return the record(s) as either a List of OnlineBankingCode
     '''   business objects or as one or more records in a DataTable
     ''' </summary>
-    Private Function ListAsOnlineBankingCodes(filterArgs As IFilterArguments) As List(Of OnlineBankingCode)
+    Private Overloads Function ListAsOnlineBankingCodes(filterArgs As IFilterArguments) As List(Of OnlineBankingCode)
         ListAsOnlineBankingCodes = New List(Of OnlineBankingCode)
         Dim sqlStatement As String
         sqlStatement = "SELECT " & _

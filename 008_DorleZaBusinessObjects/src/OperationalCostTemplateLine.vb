@@ -1662,7 +1662,7 @@ Public Class OperationalCostTemplateLine
     ''' The parent of a line is its operational cost template, so setting ParentId moves the line to
     ''' another template.
     ''' </summary>
-    Public Property ParentId As Integer Implements IParentType.ParentId
+    Public Property ParentId As Integer
         Get
             Return OperationalCostTemplateId
         End Get

@@ -334,14 +334,6 @@ Partial Public Class Order
             End Set
         End Property
 
-        ''' <summary>
-        ''' Read-only; this class gives no way to set a marketer filter.
-        ''' </summary>
-        Public ReadOnly Property MarketerId(Optional arithOperator As String = "=") As Integer
-            Get
-                Return Me.GetFilterValue(Of Integer)(Order.TABLE_NAME, "MarketerId", 0)
-            End Get
-        End Property
     End Class
 
 

@@ -325,7 +325,7 @@ Public Class OrderImportFormat
         ' CType turns Nothing into 0, so a Nothing id is rejected here as well. A non-numeric
         ' value throws InvalidCastException instead of returning an error result.
         If CType(value, Int32) = 0 Then
-            Return New MethodResult(MethodResult.MethodResultStatus.Error, "Unable to open record where Id has not been specified.")
+            Return New MethodResult(IMethodResult.MethodResultStatus.Error, "Unable to open record where Id has not been specified.")
         End If
         Dim f As New FilterArguments
         With f
@@ -392,7 +392,7 @@ Public Class OrderImportFormat
                     If broadCastEvents = True Then
                         Broadcast(myAction, Me.ID())
                     End If
-                    methodResult1.Result = MethodResult.MethodResultStatus.Success
+                    methodResult1.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     methodResult1.Result = IMethodResult.MethodResultStatus.DatabaseError
                 End If
@@ -411,7 +411,7 @@ Public Class OrderImportFormat
                 ' With no changes nothing is written, audited or broadcast, yet the result is
                 ' still Success.
                 If Me.HasChanges = False Then
-                    Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                    Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 End If
                 Dim myCmd As System.Data.Common.DbCommand
                 Try
@@ -444,7 +444,7 @@ Public Class OrderImportFormat
                     ' on, a later save updates this row instead of inserting another.
                     OldId = Me.ID
                     mbIsNew = False
-                    result.Result = MethodResult.MethodResultStatus.Success
+                    result.Result = IMethodResult.MethodResultStatus.Success
                 Catch ex As Exception
                     ' Any exception is returned inside the MethodResult rather than rethrown, so
                     ' callers must check Result.
@@ -468,7 +468,7 @@ Public Class OrderImportFormat
                  ISystemArguments.ClientTypeIndex.Client
                 Dim methodResult1 As New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, methodResult1.ErrorMessage) Then
-                    methodResult1.Result = MethodResult.MethodResultStatus.Success
+                    methodResult1.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     methodResult1.Result = IMethodResult.MethodResultStatus.DatabaseError
                 End If
@@ -483,7 +483,7 @@ Public Class OrderImportFormat
                         If Not RecordExists(f) Then
                             AddNew()
                             Dim saveResult As IMethodResult = SaveRecord(False)
-                            If saveResult.Result <> MethodResult.MethodResultStatus.Success Then Return saveResult
+                            If saveResult.Result <> IMethodResult.MethodResultStatus.Success Then Return saveResult
                         End If
                     Next
                     For i As Int32 = 0 To unCheckedValues.Length - 1
@@ -492,11 +492,11 @@ Public Class OrderImportFormat
                         If RecordExists(f) Then
                             Me.EnforceDelete = True
                             Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(f, False, True)
-                            If deleteResult.Result <> MethodResult.MethodResultStatus.Success Then Return deleteResult
+                            If deleteResult.Result <> IMethodResult.MethodResultStatus.Success Then Return deleteResult
                         End If
                     Next
                 End With 'f
-                Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         End Select
     End Function
 
@@ -660,7 +660,7 @@ Public Class OrderImportFormat
                     If broadCastEvents = True Then
                         Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
                     End If
-                    methodResult1.Result = MethodResult.MethodResultStatus.Success
+                    methodResult1.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     methodResult1.Result = IMethodResult.MethodResultStatus.DatabaseError
                 End If
@@ -675,17 +675,17 @@ Public Class OrderImportFormat
                     If (Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction)) And Me.EnforceDelete = False Then
                         'If we can't enforce the delete and we're trying to 
                         'delete an already deleted record then don't do anything!
-                        Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                        Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
-                    If result.Result <> MethodResult.MethodResultStatus.Success Then Return result
+                    If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
                     ' This always passes True for ignoreWarnings, so warnings never block a local
                     ' delete at this step. The caller's ignoreWarnings reaches only DeleteChildren
                     ' and the remote provider.
                     result = DeleteRecordOK(value, True)
-                    If result.Result <> MethodResult.MethodResultStatus.Success Then Return result
+                    If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
 
                     result = Me.DeleteChildren(CType(value, Int32), broadCastEvents, ignoreWarnings)
-                    If result.Result <> MethodResult.MethodResultStatus.Success Then Return result
+                    If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
 
                     Dim f As New FilterArguments
                     With f
@@ -701,7 +701,7 @@ Public Class OrderImportFormat
                     If broadCastEvents = True Then
                         Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
-                    Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                    Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
                     If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = CType(&H80131904, Int32) Then
                         'SQL 2008 Running, this is the code for FK constraint violation
@@ -716,22 +716,22 @@ Public Class OrderImportFormat
 
     ''' <summary>Overridable function that allows additional validation or tasks before deleting an Order Import Format record.</summary>
     Public Overrides Function DeleteRecordOK(ByVal value As Object, ByVal ignoreWarnings As Boolean) As IMethodResult
-        Dim methodResult1 As New MethodResult(MethodResult.MethodResultStatus.Error)
+        Dim methodResult1 As New MethodResult(IMethodResult.MethodResultStatus.Error)
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.Web,
                  ISystemArguments.ClientTypeIndex.Client
                 If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, methodResult1.ErrorMessage, methodResult1.WarningMessage, ignoreWarnings) Then
-                    methodResult1.Result = MethodResult.MethodResultStatus.Success
+                    methodResult1.Result = IMethodResult.MethodResultStatus.Success
                 Else
-                    methodResult1.Result = MethodResult.MethodResultStatus.Error
+                    methodResult1.Result = IMethodResult.MethodResultStatus.Error
                 End If
                 Return methodResult1
             Case Else
                 Dim ClassName As String = Me.ClassNameAsWords
                 If Len(methodResult1.ErrorMessage) > 0 Then Return methodResult1 'Can't Delete this record
-                If ignoreWarnings Then Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                If ignoreWarnings Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 If Len(methodResult1.WarningMessage) > 0 Then Return methodResult1 'show warning
-                methodResult1.Result = MethodResult.MethodResultStatus.Success
+                methodResult1.Result = IMethodResult.MethodResultStatus.Success
                 Return methodResult1
         End Select
     End Function
@@ -760,7 +760,7 @@ Public Class OrderImportFormat
     ''' <returns>A <see cref="IMethodResult"></see> indicating the success of the method.</returns>
     Protected Overrides Function DeleteChildren(ByVal value As Object, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As IMethodResult
         Try
-            Dim methodResult1 As IMethodResult = New MethodResult(MethodResult.MethodResultStatus.Success)
+            Dim methodResult1 As IMethodResult = New MethodResult(IMethodResult.MethodResultStatus.Success)
             Return methodResult1
         Catch ex As Exception
             Return New MethodResult("Error deleting child records for Order Import Format", ex)
@@ -786,14 +786,14 @@ Public Class OrderImportFormat
         Dim methodResult1 As IMethodResult = myParent.OpenRecord(value)
         ' Failures here are thrown as ApplicationException instead of being returned as a
         ' MethodResult.
-        If methodResult1.Result <> MethodResult.MethodResultStatus.Success Then Throw New ApplicationException(methodResult1.ErrorMessage)
+        If methodResult1.Result <> IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException(methodResult1.ErrorMessage)
         ' This must be read before the next line overwrites DeletedDate. It is one minute before
         ' the parent's deleted date; for example, a deletion at 14:05 gives 14:04, which is passed
         ' on to ReActivateChildRecords.
         Dim originalDeletedDate As Date = myParent.DeletedDate.AddMinutes(-1)
         myParent.DeletedDate = Torvovia.Interfaces.Constants.EmptyDateValue
         methodResult1 = myParent.SaveRecord()
-        If methodResult1.Result <> MethodResult.MethodResultStatus.Success Then Throw New ApplicationException(methodResult1.ErrorMessage)
+        If methodResult1.Result <> IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException(methodResult1.ErrorMessage)
         ReActivateChildRecords(value, originalDeletedDate)
     End Sub
 

@@ -38,7 +38,7 @@ Public Class OrderLineDespatchPalletValidator
 
     Public Property OrderId As Integer Implements IOrderPalletValidator.OrderId
 
-    Public ReadOnly Property Order As Order Implements IOrderPalletValidator.Order
+    Public ReadOnly Property Order As Order
         Get
             ' Cached record is re-synced to OrderId on every read. OrderId 0 gives a blank new
             ' record instead of a database read.
@@ -72,7 +72,7 @@ Public Class OrderLineDespatchPalletValidator
 
     Public Property DespatchId As Integer Implements IOrderPalletValidator.DespatchId
 
-    Public ReadOnly Property Despatch As Despatch Implements IOrderPalletValidator.Despatch
+    Public ReadOnly Property Despatch As Despatch
         Get
             If _despatch Is Nothing Then
                 _despatch = New Despatch(_SysArgs, _trans)

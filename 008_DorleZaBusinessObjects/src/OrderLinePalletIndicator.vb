@@ -698,7 +698,7 @@ Public Class OrderLinePalletIndicator
             With filterArgs
                 .ClearFilterParameters()
                 .Id("=") = CInt(value)
-                Using deleteCommand As Data.Common.DbCommand = Me.CreateDeleteDbCommand(filterArgs)
+                Using deleteCommand As Global.System.Data.Common.DbCommand = Me.CreateDeleteDbCommand(filterArgs)
                     ExecuteNonQuery(mSysArgs, mDbTransaction, deleteCommand)
                 End Using
             End With
@@ -875,7 +875,7 @@ Public Class OrderLinePalletIndicator
 
         Dim sWhere As String = CreateWhereFromArrayList(filterArgs)
 
-        Using dbcmd As Data.Common.DbCommand = CreateCommand(mDb, mDbTransaction, filterArgs, sSelect, sWhere, sOrderBy, sGroupBy)
+        Using dbcmd As Global.System.Data.Common.DbCommand = CreateCommand(mDb, mDbTransaction, filterArgs, sSelect, sWhere, sOrderBy, sGroupBy)
             Return ExecuteDataTable(mSysArgs, mDbTransaction, dbcmd)
         End Using
     End Function
@@ -1357,7 +1357,7 @@ Public Class OrderLinePalletIndicator
         End Function
     End Class
 
-    Protected Overrides Function EnhanceFieldUIPromptText(ByVal tableDesignFullName As String, _
+    Protected Function EnhanceFieldUIPromptText(ByVal tableDesignFullName As String, _
                                                           ByVal presentedFieldName As String) As String
         Select Case tableDesignFullName & presentedFieldName
             Case Else

@@ -474,7 +474,7 @@ Public Class OrderMarketClearances
     ''' SaveRecord passes mbIsNew as bIsInsert, so the command chosen here and the timestamp
     ''' parameter direction agree.
     ''' </summary>
-    Protected Overrides Function SaveRecordDbCommandCreate(ByRef myDb As Data.Database, bIsInsert As Boolean) As DbCommand
+    Protected Overrides Function SaveRecordDbCommandCreate(ByRef myDb As Database, bIsInsert As Boolean) As DbCommand
         ' This function creates the DB Command to insert a new record or update an existing record
         ' it is called to Save a record (see function directly above)
 
@@ -489,7 +489,7 @@ Public Class OrderMarketClearances
         Return myDbCommand
     End Function
 
-    Protected Overrides Function CreateInsertDbCommand(ByVal myDb As Data.Database) As DbCommand
+    Protected Overrides Function CreateInsertDbCommand(ByVal myDb As Database) As DbCommand
         Dim myDbCommand As DbCommand
         Dim sb As New System.Text.StringBuilder
 
@@ -513,7 +513,7 @@ Public Class OrderMarketClearances
         Return myDbCommand
     End Function
 
-    Protected Overrides Function CreateUpdateDbCommand(ByVal myDb As Data.Database) As DbCommand
+    Protected Overrides Function CreateUpdateDbCommand(ByVal myDb As Database) As DbCommand
         Dim sbUpdateSQL As New System.Text.StringBuilder
         sbUpdateSQL.Append("UPDATE [dbo].[OrderMarketClearances] SET ")
         sbUpdateSQL.Append(SaveRecordUpdateSQLGet())                   ' Contains all the Fields
@@ -533,7 +533,7 @@ Public Class OrderMarketClearances
         Return myDbCommand
     End Function
 
-    Protected Overrides Sub SaveRecordDbCommandCreateAddParameters(ByRef myDb As Data.Database, myDbCommand As DbCommand, bIsInsert As Boolean)
+    Protected Overrides Sub SaveRecordDbCommandCreateAddParameters(ByRef myDb As Database, myDbCommand As DbCommand, bIsInsert As Boolean)
         myDb.AddInParameter(myDbCommand, DISPLAY_FIELDNAME, DbType.Int32, OrderId)
         myDb.AddInParameter(myDbCommand, "MarketId", DbType.Int32, MarketId)
         myDb.AddInParameter(myDbCommand, "DeletedDate", DbType.DateTime, DeletedDate)

@@ -10,7 +10,7 @@ Imports System.Data.Common
 Public Class OrderPalletValidator
     Implements IOrderPalletValidator
 
-    Public ReadOnly Property SysArgs As ISystemArguments
+    Public ReadOnly Property SysArgs As ISystemArguments Implements IOrderPalletValidator.SysArgs
     Private _order As Order
     Private _despatch As Despatch
     Private _productIds As IEnumerable(Of Integer)
@@ -32,7 +32,7 @@ Public Class OrderPalletValidator
     ''' object is reopened or reset. An OrderId of 0 gives a blank new record rather than an
     ''' error.
     ''' </summary>
-    Public ReadOnly Property Order As Order Implements IOrderPalletValidator.Order
+    Public ReadOnly Property Order As Order
         Get
             If _order Is Nothing Then
                 _order = New Order(_SysArgs, _trans)
@@ -65,7 +65,7 @@ Public Class OrderPalletValidator
     ''' <summary>
     ''' Same caching and reload rules as Order, keyed on DespatchId.
     ''' </summary>
-    Public ReadOnly Property Despatch As Despatch Implements IOrderPalletValidator.Despatch
+    Public ReadOnly Property Despatch As Despatch
         Get
             If _despatch Is Nothing Then
                 _despatch = New Despatch(_SysArgs, _trans)
@@ -89,7 +89,7 @@ Public Class OrderPalletValidator
         End Get
     End Property
 
-    Public Property ProductsUpdated As Boolean Implements IOrderPalletValidator.ProductsUpdated
+    Public Property ProductsUpdated As Boolean
     Public ReadOnly Property ValidIds As IEnumerable(Of Integer) Implements IOrderPalletValidator.ValidIds
         Get
             If OrderId = 0 Then
@@ -247,8 +247,7 @@ Public Class OrderPalletValidator
         Return _productAllocator.GetAllocatedOrderLineForProduct(productId, facilityId, units, weight)
     End Function
 
-    Public Function GetValidatedOrderLine(productId As Integer, facilityId As Integer) As IAllocationOrderLine _
-                                        Implements IOrderPalletValidator.GetValidatedOrderLine
+    Public Function GetValidatedOrderLine(productId As Integer, facilityId As Integer) As IAllocationOrderLine
         Return _productAllocator.GetAllocatedOrderLineForProduct(productId, facilityId)
     End Function
 

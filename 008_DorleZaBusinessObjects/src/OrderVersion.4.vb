@@ -11,7 +11,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 Imports System.Linq
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 Imports LocalResources = DorleZa.BusinessObjects.My.Resources.LocalFPMPResources
 
 Partial Public Class OrderVersion

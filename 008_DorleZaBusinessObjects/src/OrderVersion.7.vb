@@ -6,18 +6,6 @@ Partial Public Class OrderVersion
 	Partial Public Class FilterArguments
 		Inherits Torvovia.Core.BaseFilterArguments
 
-		''' <summary>
-		''' Each property here adds one filter on an OrderVersion column through SetFilter. The
-		''' optional argument is the comparison operator, "=" by default, e.g.
-		''' args.CutOff("&gt;=") = cutOffDate. Trade is WriteOnly: it can be set but, unlike the
-		''' other filters, not read back.
-		''' </summary>
-		Public WriteOnly Property Trade(Optional arithOperator As String = "=") As Boolean
-			Set(value As Boolean)
-				SetFilter(TABLE_NAME, "Trade", DbType.Boolean, value, arithOperator)
-			End Set
-		End Property
-
 		Public Property AutoTransfer(Optional arithOperator As String = "=") As Boolean
 			Get
 				' Getters ignore the operator argument and read the value stored under the

@@ -1,5 +1,6 @@
 Imports Csla
 Imports DorleZa
+Imports DorleZa.Interfaces
 
 Imports DorleZa.Models
 
@@ -16,23 +17,6 @@ Partial Public Class Pack
     Implements IBulkTransactionClass
 
 #Region "Business Methods"
-    ''' <summary>
-    ''' Members get the values 0 to 9 in declaration order, from K = 0 to Y = 9. Inserting or moving
-    ''' a member changes the number of every member after it.
-    ''' </summary>
-    Public Enum DateSubstitution
-        K ' Pack Time
-        P ' Packed
-        H ' Harvest
-        Q
-        U ' Use
-        A ' Use By
-        L ' Lot
-        I ' PrIP
-        T ' Time
-        Y ' Year
-    End Enum
-
     Partial Public Class FilterArguments
         Inherits BaseFilterArguments
 

@@ -13,7 +13,7 @@ Partial Public Class Pack
     ''' Builds the pack list query for the given filter and runs it through the base FetchList
     ''' overload. Only an empty OptionalStringArgument is supported.
     ''' </summary>
-    Public Overrides Function FetchList(filterArgs As IFilterArguments, Optional orderBySql As String = Nothing) As Object
+    Public Overrides Function FetchList(filterArgs As IFilterArguments, orderBySql As String) As Object
         ' A missing filter becomes an empty FilterArguments, so the Select Case and the where
         ' builder below always get an object.
         If filterArgs Is Nothing Then filterArgs = New FilterArguments

@@ -88,7 +88,7 @@ Partial Public Class Pack
                                                          ByVal tran As System.Data.Common.DbTransaction,
                                                          ByRef packNumbers As List(Of String),
                                                          ByVal receiptedDate As Date,
-                                                         ByVal packstatus As PackStatusIndex,
+                                                         ByVal packstatus As PackStatus.PackStatusIndex,
                                                 Optional ByVal harvestDate As Date = #12/31/2099#) As IMethodResult
         Try
             packNumbers = GeneratePackNumbers(mSysArgs, facilityId, numPacks)
@@ -251,7 +251,7 @@ Partial Public Class Pack
                                                          ByVal packWeight As Decimal,
                                                          ByVal receiptedDate As Date,
                                                          ByVal tran As System.Data.Common.DbTransaction,
-                                                         ByVal packstatus As PackStatusIndex,
+                                                         ByVal packstatus As PackStatus.PackStatusIndex,
                                        Optional ByVal packjobDict As Dictionary(Of String, Integer) = Nothing,
                                        Optional ByVal packnumberMapping As Dictionary(Of String, String) = Nothing,
                                        Optional ByVal harvestDate As Date = #12/31/2099#) As IMethodResult
@@ -328,7 +328,7 @@ Partial Public Class Pack
     ''' Opens and commits its own transaction only when MyDbTransaction is Nothing. Otherwise the
     ''' caller owns it, and the connection closed in Finally is only the one opened here.
     ''' </summary>
-    Public Function CreatePacks(ByVal objPackJob As PackJob, ByVal numPacks As Integer, ByRef packNumbers As List(Of String), ByRef errMsg As String, ByVal packWeights As Decimal, ByVal tempPalletId As Integer, packstatus As PackStatusIndex, Optional ByVal MyDbTransaction As System.Data.Common.DbTransaction = Nothing, Optional nextSequenceNumber As Integer = 0) As Boolean
+    Public Function CreatePacks(ByVal objPackJob As PackJob, ByVal numPacks As Integer, ByRef packNumbers As List(Of String), ByRef errMsg As String, ByVal packWeights As Decimal, ByVal tempPalletId As Integer, packstatus As PackStatus.PackStatusIndex, Optional ByVal MyDbTransaction As System.Data.Common.DbTransaction = Nothing, Optional nextSequenceNumber As Integer = 0) As Boolean
         Dim CommitAtEnd As Boolean = (MyDbTransaction Is Nothing)
         Dim t As System.Data.Common.DbConnection = Nothing
         Try
@@ -459,7 +459,7 @@ Partial Public Class Pack
                                          ByVal pickRateId As Integer,
                                          ByVal receiptedDate As Date,
                                          ByVal pickerId As Integer,
-                                         ByVal packstatus As PackStatusIndex,
+                                         ByVal packstatus As PackStatus.PackStatusIndex,
                                 Optional ByVal MyDbTransaction As System.Data.Common.DbTransaction = Nothing,
                                 Optional ByVal receptAmendment As Boolean = False,
                                 Optional ByVal harvestDate As Date = #12/31/2099#,

@@ -109,9 +109,9 @@ Partial Public Class Pack
     End Property
     ''' <summary>
     ''' Shadows hides the base member but keeps the base behaviour, and it is what exposes
-    ''' GetPropertyValue through IBaseBusinessClass.
+    ''' GetPropertyValue through IBulkTransactionClass.
     ''' </summary>
-    Public Shadows Function GetPropertyValue(propertyName As String, defaultValue As Object) As Object Implements IBaseBusinessClass.GetPropertyValue
+    Public Shadows Function GetPropertyValue(propertyName As String, defaultValue As Object) As Object Implements IBulkTransactionClass.GetPropertyValue
         Return MyBase.GetPropertyValue(propertyName, defaultValue)
     End Function
 #End Region
@@ -120,7 +120,7 @@ Partial Public Class Pack
     ''' <summary>
     ''' Always True for this class.
     ''' </summary>
-    ReadOnly Property BroadcastClass As Boolean Implements IBaseBusinessClass.BroadcastClass
+    ReadOnly Property BroadcastClass As Boolean Implements IBulkTransactionClass.BroadcastClass
         Get
             Return True
         End Get
@@ -138,7 +138,7 @@ Partial Public Class Pack
     ''' <summary>
     ''' Only PackNumber is offered as a lookup field, typed as a string.
     ''' </summary>
-    Public Function LookupFields() As Dictionary(Of String, DbType) Implements IBaseBusinessClass.LookupFields
+    Public Function LookupFields() As Dictionary(Of String, DbType) Implements IBulkTransactionClass.LookupFields
         Dim d As Dictionary(Of String, DbType) = New Dictionary(Of String, DbType)
         d.Add(DISPLAY_FIELDNAME, DbType.String)
         Return d

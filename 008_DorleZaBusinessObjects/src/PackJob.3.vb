@@ -4,7 +4,6 @@ Imports System.ServiceModel
 Imports Microsoft.Practices.EnterpriseLibrary.Data
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IDataObject
 
 #End Region 'Imports
 

@@ -555,14 +555,5 @@ Partial Public Class PackJob
             End Set
         End Property
 
-        Public Property PromptForPackQuantity(Optional ByVal arithOperator As String = "=") As Boolean
-            Get
-                Return GetFilterValue(Of Boolean)(PackJob.TABLE_NAME, "PromptForPackQuantity", Nothing)
-            End Get
-            Set(ByVal value As Boolean)
-                SetFilter(PackJob.TABLE_NAME, "PromptForPackQuantity", DbType.Boolean, value, arithOperator)
-            End Set
-        End Property
-
     End Class
 End Class

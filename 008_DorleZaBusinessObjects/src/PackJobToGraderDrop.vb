@@ -1,6 +1,6 @@
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IObjectEvents
+Imports zalbeRexAction = Torvovia.Interfaces.IObjectEvents.zalbeRexAction
 Imports Torvovia.Interfaces.IMethodResult.MethodResultStatus
 Imports Microsoft.Practices.EnterpriseLibrary.Data
 Imports System.Reflection

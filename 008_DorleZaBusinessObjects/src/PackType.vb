@@ -586,7 +586,7 @@ Public Class PackType
     Public Overrides Function OpenRecord(ByVal value As Object) As IMethodResult
         ' CInt(Nothing) is also 0, so a missing value returns RecordNotFound without a query.
         If CInt(value) = 0 Then
-            Return New MethodResult(MethodResult.MethodResultStatus.RecordNotFound, "Unable to open record where Id has not been specified.")
+            Return New MethodResult(IMethodResult.MethodResultStatus.RecordNotFound, "Unable to open record where Id has not been specified.")
         End If
 
         Dim filterArgs As New PackType.FilterArguments()
@@ -656,9 +656,9 @@ Public Class PackType
                             ' Events are broadcast only after the provider reports success.
                             Broadcast(SaveAction, Me.ID)
                         End If
-                        .Result = MethodResult.MethodResultStatus.Success
+                        .Result = IMethodResult.MethodResultStatus.Success
                     Else
-                        .Result = MethodResult.MethodResultStatus.DataError
+                        .Result = IMethodResult.MethodResultStatus.DataError
                     End If
                 End With
                 Return saveResult
@@ -679,7 +679,7 @@ Public Class PackType
         ' Validation runs before this check, so an unchanged but invalid record still returns its
         ' errors.
         If Me.HasChanges = False Then
-            Return New MethodResult(MethodResult.MethodResultStatus.Success)
+            Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         End If
 
         Try
@@ -692,7 +692,7 @@ Public Class PackType
             ' user saved first, so the caller must reopen the record before saving again.
             If iNumRowsAffected = 0 Then
                 Me.ReOpenRequired = True
-                Return New MethodResult(MethodResult.MethodResultStatus.DBConcurrencyError)
+                Return New MethodResult(IMethodResult.MethodResultStatus.DBConcurrencyError)
 
             Else
                 ' Get the Id and concurrency fields back from the stored procedure
@@ -724,7 +724,7 @@ Public Class PackType
                 ' Set new flag to false now that data is saved.
                 Me.mbIsNew = False
 
-                iMethodResult.Result = MethodResult.MethodResultStatus.Success
+                iMethodResult.Result = IMethodResult.MethodResultStatus.Success
             End If
 
         Catch ex As Exception
@@ -932,7 +932,7 @@ Public Class PackType
     Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As IMethodResult
         ' Equals(0) matches only a boxed Integer zero.
         If value.Equals(0) Then
-            Return New MethodResult(MethodResult.MethodResultStatus.RecordNotFound, "Unable to delete " & ClassNameAsWords & " & record where PackTypeId has not been specified.")
+            Return New MethodResult(IMethodResult.MethodResultStatus.RecordNotFound, "Unable to delete " & ClassNameAsWords & " & record where PackTypeId has not been specified.")
         End If
 
         Dim iMethodResult As IMethodResult
@@ -947,9 +947,9 @@ Public Class PackType
                         If broadCastEvents Then
                             Broadcast(IObjectEvents.zalbeRexAction.delete, Me.ID)
                         End If
-                        .Result = MethodResult.MethodResultStatus.Success
+                        .Result = IMethodResult.MethodResultStatus.Success
                     Else
-                        .Result = MethodResult.MethodResultStatus.DataError
+                        .Result = IMethodResult.MethodResultStatus.DataError
                     End If
                 End With
                 Return iMethodResult
@@ -960,21 +960,21 @@ Public Class PackType
             ' A record whose DeletedDate is already before the server date is reported as deleted
             ' without further work, unless EnforceDelete is set.
             If Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And EnforceDelete = False Then
-                Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
 
-            If iMethodResult.Result <> MethodResult.MethodResultStatus.Success Then
+            If iMethodResult.Result <> IMethodResult.MethodResultStatus.Success Then
                 Return iMethodResult
             End If
 
             ' Runs with warnings ignored, so only blocking dependency errors stop the delete here.
             iMethodResult = Me.DeleteRecordOK(value, True)
-            If iMethodResult.Result <> MethodResult.MethodResultStatus.Success Then
+            If iMethodResult.Result <> IMethodResult.MethodResultStatus.Success Then
                 Return iMethodResult
             End If
 
             iMethodResult = Me.DeleteChildren(CInt(value), broadCastEvents, ignoreWarnings)
-            If iMethodResult.Result <> MethodResult.MethodResultStatus.Success Then
+            If iMethodResult.Result <> IMethodResult.MethodResultStatus.Success Then
                 Return iMethodResult
             End If
 
@@ -998,7 +998,7 @@ Public Class PackType
                 Broadcast(IObjectEvents.zalbeRexAction.delete, value)
             End If
 
-            Return New MethodResult(MethodResult.MethodResultStatus.Success)
+            Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
             If TypeOf ex Is SqlClient.SqlException Then
@@ -1017,14 +1017,14 @@ Public Class PackType
     ''' </summary>
     Public Overrides Function DeleteRecordOK(ByVal value As Object, ByVal ignoreWarnings As Boolean) As IMethodResult
 
-        Dim isMethodResult As New MethodResult(MethodResult.MethodResultStatus.RecordNotFound)
+        Dim isMethodResult As New MethodResult(IMethodResult.MethodResultStatus.RecordNotFound)
 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WebService
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, isMethodResult.ErrorMessage, isMethodResult.WarningMessage, ignoreWarnings) Then
-                    isMethodResult.Result = MethodResult.MethodResultStatus.Success
+                    isMethodResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
-                    isMethodResult.Result = MethodResult.MethodResultStatus.RecordNotFound
+                    isMethodResult.Result = IMethodResult.MethodResultStatus.RecordNotFound
                 End If
                 Return isMethodResult
         End Select
@@ -1057,14 +1057,14 @@ Public Class PackType
 
         ' With ignoreWarnings, anything short of an error counts as success.
         If ignoreWarnings Then
-            Return New MethodResult(MethodResult.MethodResultStatus.Success)
+            Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         End If
 
         If Len(isMethodResult.WarningMessage) > 0 Then
             Return isMethodResult
         End If
 
-        isMethodResult.Result = MethodResult.MethodResultStatus.Success
+        isMethodResult.Result = IMethodResult.MethodResultStatus.Success
         Return isMethodResult
     End Function
 
@@ -1085,7 +1085,7 @@ Public Class PackType
     Protected Overrides Function DeleteChildren(ByVal value As Object, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As IMethodResult
         Try
             ' There are no child records to cascade here, so this always returns Success.
-            Return New MethodResult(MethodResult.MethodResultStatus.Success)
+            Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
             Return New MethodResult("Error deleting child records for Pack Type", ex)
@@ -1539,12 +1539,12 @@ Public Class PackType
             Dim openResult As IMethodResult = OpenRecordByPackTypeCode(code)
             ' An open failure is thrown so the Catch below returns it as DataError, with the code
             ' in the message.
-            If openResult.Result <> MethodResult.MethodResultStatus.Success Then Throw New Exception(openResult.ErrorMessage)
+            If openResult.Result <> IMethodResult.MethodResultStatus.Success Then Throw New Exception(openResult.ErrorMessage)
             openResult = Nothing
 
             Return oResults
         Catch ex As Exception
-            Return New MethodResult(MethodResult.MethodResultStatus.DataError, $"Error opening pack type {code}. {ex.Message}")
+            Return New MethodResult(IMethodResult.MethodResultStatus.DataError, $"Error opening pack type {code}. {ex.Message}")
         End Try
     End Function
 

@@ -597,9 +597,9 @@ Public Class PackagingMaterialInventory
             Case ISystemArguments.ClientTypeIndex.AdminSurrogateClient, ISystemArguments.ClientTypeIndex.WCFClient
                 Dim iMethodResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, iMethodResult.ErrorMessage) Then
-                    iMethodResult.Result = IMethodResult.MethodResultStatus.Success
+                    iMethodResult.Result = MethodResultStatus.Success
                 Else
-                    iMethodResult.Result = IMethodResult.MethodResultStatus.UnexpectedError
+                    iMethodResult.Result = MethodResultStatus.UnexpectedError
                 End If
                 Return iMethodResult
             Case Else
@@ -908,13 +908,13 @@ Public Class PackagingMaterialInventory
     Public Overrides Function DeleteRecordOK(value As Object, ignoreWarnings As Boolean) As IMethodResult
         ' The result starts as Failed, so the remote provider must report success for the client
         ' branch to pass.
-        Dim iMethodResult As New MethodResult(IMethodResult.MethodResultStatus.Failed)
+        Dim iMethodResult As New MethodResult(MethodResultStatus.Failed)
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.AdminSurrogateClient, ISystemArguments.ClientTypeIndex.WCFClient
                 If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, iMethodResult.ErrorMessage, iMethodResult.WarningMessage, ignoreWarnings) Then
-                    iMethodResult.Result = IMethodResult.MethodResultStatus.Success
+                    iMethodResult.Result = MethodResultStatus.Success
                 Else
-                    iMethodResult.Result = IMethodResult.MethodResultStatus.Failed
+                    iMethodResult.Result = MethodResultStatus.Failed
                 End If
                 Return iMethodResult
             Case Else
@@ -927,14 +927,14 @@ Public Class PackagingMaterialInventory
                 End If
 
                 If ignoreWarnings = True Then
-                    Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+                    Return New MethodResult(MethodResultStatus.Success)
                 End If
 
                 If Len(iMethodResult.WarningMessage) > 0 Then
                     Return iMethodResult
                 End If
 
-                iMethodResult.Result = IMethodResult.MethodResultStatus.Success
+                iMethodResult.Result = MethodResultStatus.Success
                 Return iMethodResult
         End Select
 

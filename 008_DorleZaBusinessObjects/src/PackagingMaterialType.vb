@@ -12,7 +12,6 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 Imports Torvovia.Core
 Imports Torvovia.Core.Data
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IObjectEvents
 
 ''' <summary>
 ''' Business object for one packaging material type row. Web clients are served through

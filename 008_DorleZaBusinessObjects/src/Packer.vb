@@ -1179,7 +1179,7 @@ Public Class Packer
         Return ListAsPackers(Nothing)
     End Function
 
-    Private Function ListAsPackers(ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As List(Of Packer)
+    Private Overloads Function ListAsPackers(ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As List(Of Packer)
         Dim myDataList As New List(Of Packer)
         Const sql As String = "SELECT  PackerId, PackerCode, PackerDescription, PackerPackingCode, NextUniquePackNumber, NextUniquePalletNumber, DeletedDate, CreatedDateTime, ConcurTimeStamp, BatchCreationRuleId FROM [dbo].[Packer]"
 

@@ -1,5 +1,5 @@
 Imports DorleZa.Interfaces
-Imports DorleZa.Interfaces.IHardwarePeripheralInputHandler
+Imports InputResult = DorleZa.Interfaces.IHardwarePeripheralInputHandler.InputResult
 
 ''' <summary>
 ''' Reads a fixed-position weight from each CR LF-terminated line.

@@ -2,7 +2,7 @@ Imports DorleZa.Interfaces.DorleZaConstants
 Imports System.Data.Common
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 Public Class PackjobPalletiseHelper
 
     Public Shared Function CreatePackAndPallet(ByVal sysArgs As ISystemArguments, facilityId As Integer, ByRef packJob As PackJob, ByRef newPalletId As Integer, ByRef printBaseLabel As Boolean, ByRef pack As Pack, printingStationAreaId As Integer, packWeight As Decimal) As IMethodResult

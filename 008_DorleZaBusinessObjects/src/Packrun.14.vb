@@ -521,15 +521,6 @@ Partial Public Class Packrun
             End Set
         End Property
 
-        ''' <summary>
-        ''' Read-only: PickDays can be read back but cannot be set through this class.
-        ''' </summary>
-        Public ReadOnly Property PickDays(Optional arithOperator As String = "=") As Integer
-            Get
-                Return GetFilterValue(Of Integer)(TABLE_NAME, "PickDays", 0)
-            End Get
-        End Property
-
 #End Region
 
     End Class

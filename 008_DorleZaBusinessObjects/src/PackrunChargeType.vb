@@ -14,7 +14,6 @@ Imports System.Reflection
 Imports Microsoft.Practices.EnterpriseLibrary.Data
 Imports System.Runtime.Serialization
 Imports System.Text
-Imports Torvovia.Interfaces.IObjectEvents
 Imports System.ComponentModel
 Imports System.ComponentModel.DataAnnotations
 Imports System.Web.UI.WebControls
@@ -2427,7 +2426,7 @@ Public Class PackrunChargeType
     ''' </summary>
     ''' <param name="filterArgs">The filter arguments used to populate the table.</param>
     ''' <returns>ID and Description columns only</returns>
-    Public Function FetchListForComboControl(ByVal filterArgs As IFilterArguments, ByVal excludeSystemDefault As Boolean) As DataTable
+    Public Overloads Function FetchListForComboControl(ByVal filterArgs As IFilterArguments, ByVal excludeSystemDefault As Boolean) As DataTable
         Dim selectSql As String
         Dim orderBySql As String
         Dim joinSql As String

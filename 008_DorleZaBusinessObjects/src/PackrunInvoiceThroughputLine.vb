@@ -673,7 +673,7 @@ Partial Public Class PackrunInvoiceThroughputLine
         ' validation, concurrency check, audit and AcceptChanges below run only for other
         ' client types.
         Select Case mSysArgs.ClientType
-            Case iSystemArguments.ClientTypeIndex.Windows, iSystemArguments.ClientTypeIndex.WebDesktop
+            Case iSystemArguments.ClientTypeIndex.WinCommFoundationClient, iSystemArguments.ClientTypeIndex.WebDesktop
                 Dim rtnVal As New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveRecordData(Me, rtnVal.ErrorMessage) Then
                     If broadCastEvents Then Broadcast(actionType, ID)
@@ -750,7 +750,7 @@ Partial Public Class PackrunInvoiceThroughputLine
         Select Case mSysArgs.ClientType
             ' Desktop and web-desktop clients hand checked-list saves entirely to
             ' DalvaVanProvider.
-            Case iSystemArguments.ClientTypeIndex.Windows, iSystemArguments.ClientTypeIndex.WebDesktop
+            Case iSystemArguments.ClientTypeIndex.WinCommFoundationClient, iSystemArguments.ClientTypeIndex.WebDesktop
                 Dim rtnVal As New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, rtnVal.ErrorMessage) Then
                     rtnVal.Result = IMethodResult.MethodResultStatus.Success
@@ -977,7 +977,7 @@ Partial Public Class PackrunInvoiceThroughputLine
         ' Desktop clients hand deletion entirely to DalvaVanProvider. The broadcast there uses
         ' ID, while the path below uses value.
         Select Case mSysArgs.ClientType
-            Case iSystemArguments.ClientTypeIndex.Windows, iSystemArguments.ClientTypeIndex.WebDesktop
+            Case iSystemArguments.ClientTypeIndex.WinCommFoundationClient, iSystemArguments.ClientTypeIndex.WebDesktop
                 Dim rtnVal As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rtnVal.ErrorMessage) Then
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
@@ -1051,7 +1051,7 @@ Partial Public Class PackrunInvoiceThroughputLine
         ' a message, so it falls through to Success.
         Dim ret As New MethodResult(IMethodResult.MethodResultStatus.ValidationError)
         Select Case mSysArgs.ClientType
-            Case iSystemArguments.ClientTypeIndex.Windows, iSystemArguments.ClientTypeIndex.WebDesktop
+            Case iSystemArguments.ClientTypeIndex.WinCommFoundationClient, iSystemArguments.ClientTypeIndex.WebDesktop
                 If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, ret.ErrorMessage, ret.WarningMessage, ignoreWarnings) Then
                     ret.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -1267,7 +1267,7 @@ Partial Public Class PackrunInvoiceThroughputLine
 
         ' Desktop and web-desktop clients get the grid data from DalvaVanProvider.
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.WebDesktop
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.WebDesktop
                 Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
         End Select
 
@@ -1350,7 +1350,7 @@ Partial Public Class PackrunInvoiceThroughputLine
 
     Public Overrides Function FetchDataSet(ByVal fetchName As String, ByVal filterArgs As IFilterArguments) As System.Data.DataSet
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.WebDesktop
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.WebDesktop
                 Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
         End Select
 
@@ -1363,7 +1363,7 @@ Partial Public Class PackrunInvoiceThroughputLine
 
     Public Overrides Function PerformGenericOperation(ByVal methodName As String, ByVal szData As String, ByRef errmsg As String) As Boolean
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.WebDesktop
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.WebDesktop
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
         End Select
 
@@ -1378,7 +1378,7 @@ Partial Public Class PackrunInvoiceThroughputLine
 
     Public Overrides Function PerformGenericOperation(ByVal fetchName As String, ByVal dsData As System.Data.DataSet, ByRef errMsg As String) As Boolean
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.WebDesktop
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.WebDesktop
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
         End Select
 

@@ -123,7 +123,7 @@ Imports System.ComponentModel.DataAnnotations
             End If
         End Set
     End Property
-    <DisplayName("Packrun Invoice Throughput Line"), RadPropertyKeyAttribute("[dbo].[PackrunInvoiceThroughputLineComponent]", "PackrunInvoiceThroughputLineId"), Required(ErrorMessage:="Packrun Invoice Throughput Line is required"), UIHint("DDLPackrunInvoiceThroughputLines"), RadListFilter(True)> Public Property PackrunInvoiceThroughputLineId() As Integer
+    <DisplayName("Packrun Invoice Throughput Line"), RadPropertyKey("[dbo].[PackrunInvoiceThroughputLineComponent]", "PackrunInvoiceThroughputLineId"), Required(ErrorMessage:="Packrun Invoice Throughput Line is required"), UIHint("DDLPackrunInvoiceThroughputLines"), RadListFilter(True)> Public Property PackrunInvoiceThroughputLineId() As Integer
         Get
             Return CType(mDataRow(DISPLAY_FIELDNAME), Integer)
         End Get
@@ -162,7 +162,7 @@ Imports System.ComponentModel.DataAnnotations
             Return _packrunInvoiceThroughputLine
         End Get
     End Property
-    <DisplayName("Throughput Component"), RadPropertyKeyAttribute("[dbo].[PackrunInvoiceThroughputLineComponent]", "ThroughputComponentId"), Required(ErrorMessage:="Throughput Component is required"), UIHint("DDLThroughputComponents"), RadListFilter(True)> Public Property ThroughputComponentId() As Integer
+    <DisplayName("Throughput Component"), RadPropertyKey("[dbo].[PackrunInvoiceThroughputLineComponent]", "ThroughputComponentId"), Required(ErrorMessage:="Throughput Component is required"), UIHint("DDLThroughputComponents"), RadListFilter(True)> Public Property ThroughputComponentId() As Integer
         Get
             Return mDataRow("ThroughputComponentId")
         End Get
@@ -199,7 +199,7 @@ Imports System.ComponentModel.DataAnnotations
             Return _throughputComponent
         End Get
     End Property
-    <DisplayName("Charge Rate"), RadPropertyKeyAttribute("[dbo].[PackrunInvoiceThroughputLineComponent]", "ChargeRate"), StringLength(12), Required(ErrorMessage:="Charge Rate is required")> Public Property ChargeRate() As Decimal
+    <DisplayName("Charge Rate"), RadPropertyKey("[dbo].[PackrunInvoiceThroughputLineComponent]", "ChargeRate"), StringLength(12), Required(ErrorMessage:="Charge Rate is required")> Public Property ChargeRate() As Decimal
         Get
             Return mDataRow("ChargeRate")
         End Get
@@ -207,7 +207,7 @@ Imports System.ComponentModel.DataAnnotations
             mDataRow("ChargeRate") = Value
         End Set
     End Property
-    <DisplayName("Cost Rate"), RadPropertyKeyAttribute("[dbo].[PackrunInvoiceThroughputLineComponent]", "CostRate"), StringLength(12)> Public Property CostRate() As Decimal
+    <DisplayName("Cost Rate"), RadPropertyKey("[dbo].[PackrunInvoiceThroughputLineComponent]", "CostRate"), StringLength(12)> Public Property CostRate() As Decimal
         Get
             Return mDataRow("CostRate")
         End Get
@@ -215,7 +215,7 @@ Imports System.ComponentModel.DataAnnotations
             mDataRow("CostRate") = Value
         End Set
     End Property
-    <DisplayName("Deleted Date"), RadPropertyKeyAttribute("[dbo].[PackrunInvoiceThroughputLineComponent]", "DeletedDate"), DisplayFormat(DataFormatString:="{0:dd/MM/yy}")> Public Property DeletedDate() As DateTime
+    <DisplayName("Deleted Date"), RadPropertyKey("[dbo].[PackrunInvoiceThroughputLineComponent]", "DeletedDate"), DisplayFormat(DataFormatString:="{0:dd/MM/yy}")> Public Property DeletedDate() As DateTime
         Get
             Return mDataRow("DeletedDate")
         End Get
@@ -230,7 +230,7 @@ Imports System.ComponentModel.DataAnnotations
     ''' <summary>
     ''' DBNull is returned as Nothing, which in Visual Basic is DateTime.MinValue.
     ''' </summary>
-    <DisplayName("Created Date Time"), RadPropertyKeyAttribute("[dbo].[PackrunInvoiceThroughputLineComponent]", "CreatedDateTime"), DisplayFormat(DataFormatString:="{0:dd/MM/yy}")> Public ReadOnly Property CreatedDateTime() As DateTime
+    <DisplayName("Created Date Time"), RadPropertyKey("[dbo].[PackrunInvoiceThroughputLineComponent]", "CreatedDateTime"), DisplayFormat(DataFormatString:="{0:dd/MM/yy}")> Public ReadOnly Property CreatedDateTime() As DateTime
         Get
             If IsDBNull(mDataRow("CreatedDateTime")) Then
                 Return Nothing
@@ -243,7 +243,7 @@ Imports System.ComponentModel.DataAnnotations
     ''' The value read is sent with each UPDATE and replaced by the value SQL Server returns
     ''' after every successful save.
     ''' </summary>
-    <DisplayName("Concur Time Stamp"), RadPropertyKeyAttribute("[dbo].[PackrunInvoiceThroughputLineComponent]", "ConcurTimeStamp"), UIHint("HiddenInput")> Public Overrides Property ConcurTimeStamp() As Byte()
+    <DisplayName("Concur Time Stamp"), RadPropertyKey("[dbo].[PackrunInvoiceThroughputLineComponent]", "ConcurTimeStamp"), UIHint("HiddenInput")> Public Overrides Property ConcurTimeStamp() As Byte()
         Get
             If IsDBNull(mDataRow("ConcurTimeStamp")) Then
                 Return Nothing

@@ -718,11 +718,11 @@ Public Class PackrunLabourUnit
             action = IObjectEvents.zalbeRexAction.Update
         End If
 
-        ' Windows and Web clients hand the save to DalvaVanProvider and never run the local SQL
+        ' WCF and Web clients hand the save to DalvaVanProvider and never run the local SQL
         ' path below. Every other client type validates the record and writes it directly through
         ' mDb inside mDbTransaction.
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
                 Dim methodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveRecordData(Me, methodResult.ErrorMessage) Then
                     If broadCastEvents Then
@@ -806,7 +806,7 @@ Public Class PackrunLabourUnit
 
     Public Overrides Function SaveCheckedListData(datObject As Torvovia.Interfaces.IDataObject, parentObjectTypeName As String, parentId As Object, checkedValues() As Object, unCheckedValues() As Object, optionalArgument As Object) As Torvovia.Interfaces.IMethodResult
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
                 Dim methodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, methodResult.ErrorMessage) Then
                     methodResult.Result = IMethodResult.MethodResultStatus.Success
@@ -1009,7 +1009,7 @@ Public Class PackrunLabourUnit
         Dim myResult As IMethodResult
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
                 myResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, myResult.ErrorMessage) Then
                     If broadCastEvents Then
@@ -1075,7 +1075,7 @@ Public Class PackrunLabourUnit
     Public Overrides Function DeleteRecordOK(ByVal value As Object, ByVal ignoreWarnings As Boolean) As IMethodResult
         Dim methodResult As New MethodResult(IMethodResult.MethodResultStatus.NoIdPassed)
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
                 If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, methodResult.ErrorMessage, methodResult.WarningMessage, ignoreWarnings) Then
                     methodResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -1236,7 +1236,7 @@ Public Class PackrunLabourUnit
 
     Public Overrides Function ListAsDataTable(ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As DataTable
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
                 Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
             Case Else
                 Dim fetchName As String = filterArgs.OptionalStringArgument
@@ -1474,14 +1474,14 @@ Public Class PackrunLabourUnit
 
     Public Overrides Function FetchDataSet(ByVal fetchName As String, ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As System.Data.DataSet
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
                 Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
 
             Case Else
                 Select Case fetchName
                     Case Else
                         ' The local path supports no fetch names, so any client type other than
-                        ' Windows or Web always gets an exception.
+                        ' WCF or Web always gets an exception.
                         Throw New SystemException("FetchName = " & fetchName & " is not supported for " & MyBase.GetType.Name)
                 End Select
         End Select
@@ -1495,7 +1495,7 @@ Public Class PackrunLabourUnit
 
     Public Overrides Function PerformGenericOperation(ByVal methodName As String, ByVal szData As String, ByRef errmsg As String) As Boolean
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
             Case Else
                 Select Case methodName
@@ -1510,7 +1510,7 @@ Public Class PackrunLabourUnit
 
     Public Overrides Function PerformGenericOperation(ByVal fetchName As String, ByVal dsData As DataSet, ByRef errMsg As String) As Boolean
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
             Case Else
                 Select Case fetchName

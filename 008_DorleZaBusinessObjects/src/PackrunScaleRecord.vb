@@ -723,7 +723,7 @@ Public Class PackrunScaleRecord
         End If
     End Function
 
-    Public Overrides Function DeleteRecordOK(ByVal value As Object, Optional ByVal ignoreWarnings As Boolean = False) As IMethodResult
+    Public Overrides Function DeleteRecordOK(ByVal value As Object, ByVal ignoreWarnings As Boolean) As IMethodResult
         Dim methodResult As New MethodResult(IMethodResult.MethodResultStatus.Fail)
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.RestClient, ISystemArguments.ClientTypeIndex.RestServer

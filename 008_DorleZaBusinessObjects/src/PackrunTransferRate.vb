@@ -470,10 +470,10 @@ Imports System.ComponentModel.DataAnnotations
         Dim rSAction As IObjectEvents.zalbeRexAction = If(mbIsNew, IObjectEvents.zalbeRexAction.objectAdded,
                                                               IObjectEvents.zalbeRexAction.objectUpdated)
 
-        ' Windows and WebAPI clients hand the whole save to DalvaVanProvider. ValidateRecord, the
+        ' WCF and WebAPI clients hand the whole save to DalvaVanProvider. ValidateRecord, the
         ' timestamp check and the SQL below run only for other client types.
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.WebAPI
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.WebAPI
                 Dim providerResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveRecordData(Me, providerResult.ErrorMessage) Then
                     If broadCastEvents Then
@@ -565,12 +565,12 @@ Imports System.ComponentModel.DataAnnotations
     End Function
 
     ''' <summary>
-    ''' Windows and WebAPI clients pass the whole checked list to DalvaVanProvider. Only other client
+    ''' WCF and WebAPI clients pass the whole checked list to DalvaVanProvider. Only other client
     ''' types work through the values locally.
     ''' </summary>
     Public Overrides Function SaveCheckedListData(datObject As IDataObject, parentObjectTypeName As String, parentId As Object, checkedValues() As Object, unCheckedValues() As Object, optionalArgument As Object) As IMethodResult
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows , ISystemArguments.ClientTypeIndex.WebAPI
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient , ISystemArguments.ClientTypeIndex.WebAPI
                 Dim providerResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, providerResult.ErrorMessage) Then
                     providerResult.Result = IMethodResult.MethodResultStatus.Success
@@ -783,7 +783,7 @@ Imports System.ComponentModel.DataAnnotations
             Return New MethodResult(IMethodResult.MethodResultStatus.Warning, "Unable to delete " & ClassNameAsWords & " & record where PackrunTransferRateID has not been specified.")
         Else
             Select Case mSysArgs.ClientType
-                Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.WebAPI
+                Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.WebAPI
                     Dim providerResult As New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
                         If broadCastEvents Then
@@ -863,7 +863,7 @@ Imports System.ComponentModel.DataAnnotations
         Dim checkResult As New MethodResult(IMethodResult.MethodResultStatus.Warning)
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.WebAPI
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.WebAPI
                 If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, checkResult.ErrorMessage, checkResult.WarningMessage, ignoreWarnings) Then
                     checkResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -1023,9 +1023,9 @@ Imports System.ComponentModel.DataAnnotations
     ''' <param name="filterArgs">The optional argument used to filter Class.OptionalStringArgument arithmetic operators must be specified.</param>
     ''' <returns>Datatable containing all objects matching the specified search criteria.</returns>
     Public Overrides Function ListAsDataTable(filterArgs As IFilterArguments) As DataTable
-        ' Windows and WebAPI clients get the list from DalvaVanProvider, and the SQL below is never
+        ' WCF and WebAPI clients get the list from DalvaVanProvider, and the SQL below is never
         ' run for them.
-        If mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.Windows OrElse mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.WebAPI Then
+        If mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.WinCommFoundationClient OrElse mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.WebAPI Then
             Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
         End If
         Dim fromSql As String
@@ -1123,7 +1123,7 @@ Imports System.ComponentModel.DataAnnotations
     ' And any other related tables.  Generally used for Reports or Client side caching of data.
     Public Overrides Function FetchDataSet(ByVal fetchName As String, ByVal filterArgs As IFilterArguments) As DataSet
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.WebAPI
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.WebAPI
                 Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
             Case Else
                 ' On the local path no fetch name is supported, and every call throws
@@ -1140,7 +1140,7 @@ Imports System.ComponentModel.DataAnnotations
     ' to strip unwanted XML Tags out of the data was needed.
     Public Overrides Function PerformGenericOperation(ByVal methodName As String, ByVal szData As String, ByRef errmsg As String) As Boolean
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.WebAPI
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.WebAPI
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
             Case Else
                 ' On the local path every method name fails, with errmsg set and False returned.
@@ -1157,7 +1157,7 @@ Imports System.ComponentModel.DataAnnotations
     ' then returning an updated dataset back to the client.
     Public Overrides Function PerformGenericOperation(ByVal fetchName As String, ByVal dsData As DataSet, ByRef errMsg As String) As Boolean
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.WebAPI
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.WebAPI
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
             Case Else
                 ' On the local path every fetch name fails, with errMsg set and False returned.

@@ -4,13 +4,10 @@ Imports DorleZa.Interfaces
 Imports DorleZa.Interfaces.DorleZaConstants
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
 
 Partial Public Class Pallet
     Inherits BaseBusinessClass
     Implements IBulkTransactionClass
-
-    Public Const DISPLAY_FIELDNAME As String = "PalletNumber"
 
     ''' <summary>
     ''' Returns the pallet card rows for one pallet, with the date code of the despatch date

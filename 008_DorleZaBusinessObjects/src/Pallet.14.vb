@@ -9,8 +9,6 @@ Partial Public Class Pallet
     Inherits BaseBusinessClass
     Implements IBulkTransactionClass
 
-    Public Const DISPLAY_FIELDNAME As String = "PalletNumber"
-
     ''' <summary>
     ''' Untips every pallet and pack in palletList within one transaction. On any exception, the
     ''' object cache is dropped, nothing is committed, and the message is returned as a failed

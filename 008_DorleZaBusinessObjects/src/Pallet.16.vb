@@ -6,11 +6,6 @@ Partial Public Class Pallet
     Inherits BaseBusinessClass
 	Implements DorleZa.Interfaces.IBulkTransactionClass
 
-    ''' <summary>
-    ''' Also used as the column name for reading the pallet number from credit data rows.
-    ''' </summary>
-    Public Const DISPLAY_FIELDNAME As String = "PalletNumber"
-
 #Region "Methods"
 
     ''' <summary>

@@ -8,14 +8,6 @@ Partial Public Class Pallet
     Inherits BaseBusinessClass
     Implements IBulkTransactionClass
 
-    ''' <summary>
-    ''' The pallet detail table uses this as a column name, and ListPalletNumbersByPackJobId
-    ''' reads this name back from its query. It must stay equal to the selected PalletNumber
-    ''' column.
-    ''' </summary>
-    Public Const DISPLAY_FIELDNAME As String = "PalletNumber"
-    Public Const TABLE_NAME As String = "[dbo].[Pallet]"
-
     'Lists the markets allowed for the given batches and packruns
     Private Function CreateFilterArgs(batchIds As List(Of Integer), runIds As List(Of Integer), tran As DbTransaction) As IEnumerable(Of Integer)
 

@@ -15,9 +15,9 @@ Partial Public Class Pallet
     ''' transaction. Returns False with the reason in errMsg instead of throwing. Whatever errMsg
     ''' held on entry is appended to the open-failure messages.
     ''' </summary>
-    Private Function AllocatePalletToPackrun(ByRef errMsg As String, palletId As Integer, packrunId As Integer, transactionTypeId As TransTypeIndex, trans As Data.Common.DbTransaction) As Boolean
+    Private Function AllocatePalletToPackrun(ByRef errMsg As String, palletId As Integer, packrunId As Integer, transactionTypeId As TransTypeIndex, trans As Global.System.Data.Common.DbTransaction) As Boolean
         Dim bSharedTransaction As Boolean
-        Dim cn As Data.Common.DbConnection = Nothing
+        Dim cn As Global.System.Data.Common.DbConnection = Nothing
 
         Try
             ' With a caller's transaction, the caller owns the commit, rollback and object cache.
@@ -131,12 +131,12 @@ Partial Public Class Pallet
                        nTransTypeId As TransTypeIndex,
                        sortOrder As Integer,
              Optional orderValidator As IOrderPalletValidator = Nothing,
-             Optional trans As Data.Common.DbTransaction = Nothing,
+             Optional trans As Global.System.Data.Common.DbTransaction = Nothing,
              Optional sourcePalletId As Integer = -1,
              Optional salesImport As Boolean = False) As Boolean
 
         Dim bSharedTransaction As Boolean
-        Dim cn As Data.Common.DbConnection = Nothing
+        Dim cn As Global.System.Data.Common.DbConnection = Nothing
 
         Try
             If trans IsNot Nothing Then

@@ -7,11 +7,6 @@ Partial Public Class Pallet
     Inherits BaseBusinessClass
 
 #Region " Properties "
-    ''' <summary>
-    ''' Column name for the pallet number in the data tables this class reads and fills, including
-    ''' the source-pallet rows and the weight summary rows.
-    ''' </summary>
-    Public Const DISPLAY_FIELDNAME As String = "PalletNumber"
 #End Region
 #Region " Methods "
 

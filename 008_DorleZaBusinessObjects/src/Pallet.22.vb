@@ -10,8 +10,6 @@ Partial Public Class Pallet
     Inherits BaseBusinessClass
     Implements DorleZa.Interfaces.IBulkTransactionClass
 
-    Public Const TABLE_NAME As String = "[dbo].[Pallet]"
-
 #Region "Public Functions"
 
     ''' <summary>

@@ -8,15 +8,6 @@ Partial Public Class Pallet
         Inherits BaseFilterArguments
 
 #Region "Filter Properties"
-        ''' <summary>
-        ''' Unlike the other filters this one is write-only, so a key filter can be set but not read
-        ''' back from this object. It names the PalletId column as a literal.
-        ''' </summary>
-        Public WriteOnly Property Id(Optional ByVal arithOperator As String = "=") As Int32
-            Set(ByVal Value As Int32)
-                SetFilter(Pallet.TABLE_NAME, "PalletId", DbType.Int32, Value, arithOperator)
-            End Set
-        End Property
 
 #Region "Mandatory Fields"
 

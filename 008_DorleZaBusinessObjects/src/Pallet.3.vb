@@ -8,12 +8,6 @@ Imports System.Data.Common
 Partial Public Class Pallet
     Inherits BaseBusinessClass
 
-    ''' <summary>
-    ''' The same name serves as the SQL column, the parameter name and the field named in validation
-    ''' errors.
-    ''' </summary>
-    Public Const DISPLAY_FIELDNAME As String = "PalletNumber"
-
 
     ''' <summary>
     ''' Uses Me.ID, so the pallet must be open. Only despatches whose order belongs to the given

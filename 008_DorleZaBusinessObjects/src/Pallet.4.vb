@@ -1,4 +1,4 @@
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 Imports Torvovia.Core
 Imports DorleZa.Interfaces
 Imports Torvovia.Interfaces
@@ -646,6 +646,54 @@ Partial Public Class Pallet
         ' and sorting to the base overload.
         Return FetchListForComboControl(New FilterArguments)
 
+    End Function
+
+    ''' <summary>
+    ''' The combo list: PalletId as [ID] and PalletNumber as [Number], ordered by number.
+    ''' </summary>
+    Public Overrides Function FetchListForComboControl(ByVal filterArgs As IFilterArguments) As DataTable
+        Dim selectSql, orderBySql As String
+        Select Case filterArgs.OptionalStringArgument
+            Case ""
+                selectSql = "SELECT [dbo].[Pallet].PalletId AS [ID], [dbo].[Pallet].PalletNumber AS [Number] FROM [dbo].[Pallet]"
+                orderBySql = " ORDER BY [dbo].[Pallet].PalletNumber ASC"
+            Case Else
+                Throw New SystemException("filterArgs.OptionalStringArgument not supported.")
+        End Select
+        Return FetchListForComboControl(filterArgs, selectSql, Torvovia.Core.Data.CreateWhereFromArrayList(filterArgs), orderBySql, "")
+    End Function
+
+    Public Overrides Function FetchList(ByVal filterArgs As IFilterArguments) As Object
+        Return FetchList(filterArgs, String.Empty)
+    End Function
+
+    Public Overrides Function FetchDataSet(ByVal fetchName As String, ByVal filterArgs As IFilterArguments) As DataSet
+        Select Case mSysArgs.ClientType
+            Case ISystemArguments.ClientTypeIndex.WebServiceClient, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
+                Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
+            Case Else
+                Throw New SystemException("FetchName = " & fetchName & " is not supported for " & Me.GetType.Name)
+        End Select
+    End Function
+
+    Public Overrides Function PerformGenericOperation(ByVal methodName As String, ByVal szData As String, ByRef errmsg As String) As Boolean
+        Select Case mSysArgs.ClientType
+            Case ISystemArguments.ClientTypeIndex.WebServiceClient, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
+                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
+            Case Else
+                errmsg = "MethodName = " & methodName & " is not supported for " & Me.GetType.Name
+                Return False
+        End Select
+    End Function
+
+    Public Overrides Function PerformGenericOperation(ByVal fetchName As String, ByVal dsData As DataSet, ByRef errMsg As String) As Boolean
+        Select Case mSysArgs.ClientType
+            Case ISystemArguments.ClientTypeIndex.WebServiceClient, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
+                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
+            Case Else
+                errMsg = "FetchName = " & fetchName & " is not supported for " & Me.GetType.Name
+                Return False
+        End Select
     End Function
 
 #End Region

@@ -14,8 +14,6 @@ Partial Public Class Pallet
 
 
     Private loggingDispatch As Boolean = False
-    Public Const DISPLAY_FIELDNAME As String = "PalletNumber"
-    Public Const ClassNameToText As String = "Pallet"
 
     ''' <summary>
     ''' Counts pallets linked to the given id whose DeletedDate is on or after deletedDate. The

@@ -6,8 +6,6 @@ Imports Torvovia.Interfaces
 Partial Public Class Pallet
   Inherits BaseBusinessClass
 
-  Public Const TABLE_NAME As String = "[dbo].[Pallet]"
-
 #Region " Public Functions "
 
   ''' <summary>
@@ -562,20 +560,6 @@ HAVING
   Public Overrides ReadOnly Property TableName As String
     Get
       Return TABLE_NAME
-    End Get
-  End Property
-
-  ''' <summary>
-  ''' Returns 0 rather than DBNull when the record has no PalletId.
-  ''' </summary>
-  Public Overrides ReadOnly Property ID As Object
-    Get
-      ' if ID is dbnull return 0 - if it isn't return the value ID field.
-      If IsDBNull(Me.mDataRow("PalletId")) Then
-        Return 0
-      Else
-        Return mDataRow("PalletId")
-      End If
     End Get
   End Property
 

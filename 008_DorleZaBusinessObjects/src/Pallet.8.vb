@@ -14,8 +14,6 @@ Partial Public Class Pallet
 
 #Region "Constants"
 
-	Public Const ClassNameToText As String = "Pallet"
-
 #End Region
 
 	Public Overloads Function WriteOffPallets(ByVal reasonForLossId As Integer, ByVal writeOffValue As Decimal,

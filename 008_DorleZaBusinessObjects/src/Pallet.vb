@@ -180,7 +180,7 @@ Partial Public Class Pallet
 	''' <summary>
 	''' Return an array of lookup fields. Used in AutoCompleteExtender.
 	''' </summary>
-    Public Function LookupFields() As Dictionary(Of String, System.Data.DbType) Implements Torvovia.Interfaces.IBaseBusinessClass.LookupFields
+    Public Function LookupFields() As Dictionary(Of String, System.Data.DbType) Implements DorleZa.Interfaces.IBulkTransactionClass.LookupFields
         Dim aList As New Dictionary(Of String, System.Data.DbType)
 
 		' PalletNumber, typed as a string, is the only lookup field.

@@ -7,7 +7,7 @@ Imports DorleZa.Interfaces
 Imports DorleZa.Models
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 <DataContract>
 Public Class PalletCardType
     Inherits BaseBusinessClass

@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 Imports System.ComponentModel.DataAnnotations
 Imports System.Runtime.Serialization
 Imports System.Reflection

@@ -9,7 +9,7 @@ Partial Public Class PalletStatus
     ''' filter is set, the getters return 0, "", DateTime.MinValue or Nothing.
     ''' </summary>
     Public Class FilterArguments
-        Inherits BaseFilterArguments
+        Inherits Torvovia.Core.BaseFilterArguments
 
 
 #Region "Properties"

@@ -169,7 +169,7 @@ Imports System.Text
 
 #Region "Parent Field"
     <DisplayName("Pallet")>
-    <RadPropertyKeyAttribute(TABLE_NAME, DISPLAY_FIELDNAME)>
+    <RadPropertyKey(TABLE_NAME, DISPLAY_FIELDNAME)>
     <[Required](ErrorMessage:="Pallet is required")>
     <UIHint("DDLPallets")>
     <RadListFilterAttribute(True, 0)>
@@ -214,7 +214,7 @@ Imports System.Text
 
 #Region "PalletIndicatorId"
     <DisplayName("Pallet Indicator")>
-    <RadPropertyKeyAttribute(TABLE_NAME, "PalletIndicatorId")>
+    <RadPropertyKey(TABLE_NAME, "PalletIndicatorId")>
     <[Required](ErrorMessage:="Pallet Indicator is required")>
     <UIHint("DDLPalletIndicators")>
     <RadListFilterAttribute(True, 0)>
@@ -257,7 +257,7 @@ Imports System.Text
 
 
 #Region "DeletedDate"
-    <DisplayName("Deleted Date"), RadPropertyKeyAttribute(TABLE_NAME, "DeletedDate"), DisplayFormat(DataFormatString:="{0:dd/MM/yy}")>
+    <DisplayName("Deleted Date"), RadPropertyKey(TABLE_NAME, "DeletedDate"), DisplayFormat(DataFormatString:="{0:dd/MM/yy}")>
     Public Property DeletedDate() As Date
         Get
             Return mDataRow("DeletedDate")
@@ -275,7 +275,7 @@ Imports System.Text
 #End Region
 
 #Region "CreatedDateTime"
-    <DisplayName("Created Date Time"), RadPropertyKeyAttribute(TABLE_NAME, "CreatedDateTime"), DisplayFormat(DataFormatString:="{0:dd/MM/yy}")>
+    <DisplayName("Created Date Time"), RadPropertyKey(TABLE_NAME, "CreatedDateTime"), DisplayFormat(DataFormatString:="{0:dd/MM/yy}")>
     Public ReadOnly Property CreatedDateTime() As Date
         Get
             If IsDBNull(mDataRow("CreatedDateTime")) Then
@@ -288,7 +288,7 @@ Imports System.Text
 #End Region
 
 #Region "ConcurTimeStamp"
-    <DisplayName("Concur Time Stamp"), RadPropertyKeyAttribute(TABLE_NAME, "ConcurTimeStamp"), UIHint("HiddenInput")>
+    <DisplayName("Concur Time Stamp"), RadPropertyKey(TABLE_NAME, "ConcurTimeStamp"), UIHint("HiddenInput")>
     Public Overrides Property ConcurTimeStamp() As Byte()
         Get
             If IsDBNull(mDataRow("ConcurTimeStamp")) Then

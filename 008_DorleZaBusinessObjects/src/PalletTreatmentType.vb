@@ -296,7 +296,7 @@ Imports DorleZa.Models
       ' CInt(Nothing) is 0, so both Nothing and 0 return NoDataFound. A DBNull or a non-numeric
       ' value throws InvalidCastException.
       If CInt(value) = 0 Then
-         Return New MethodResult(MethodResult.MethodResultStatus.NoDataFound, "Unable to open record where Id has not been specified.")
+         Return New MethodResult(IMethodResult.MethodResultStatus.NoDataFound, "Unable to open record where Id has not been specified.")
       End If
 
       Dim filterArgs As New PalletTreatmentType.FilterArguments()
@@ -349,9 +349,9 @@ Imports DorleZa.Models
                   If broadCastEvents Then
                      Me.Broadcast(rAction, ID)
                   End If
-                  .Result = MethodResult.MethodResultStatus.Success
+                  .Result = IMethodResult.MethodResultStatus.Success
                Else
-                  .Result = MethodResult.MethodResultStatus.Failed
+                  .Result = IMethodResult.MethodResultStatus.Failed
                End If
                Return (providerResult)
             End With
@@ -368,7 +368,7 @@ Imports DorleZa.Models
             End If
 
             If Me.HasChanges = False Then   ' hasChanges method is virtual, descendants may extend. base method should always be called to ensure inherited logic executed
-               Return New MethodResult(MethodResult.MethodResultStatus.Success)  'note no changes is not an error ... 
+               Return New MethodResult(IMethodResult.MethodResultStatus.Success)  'note no changes is not an error ... 
             End If
 
             Try
@@ -381,7 +381,7 @@ Imports DorleZa.Models
                ' again.
                If Torvovia.Core.Data.ExecuteNonQuery(mSysArgs, mDbTransaction, myDbCommand) = 0 Then ' ExecuteNonQuery will return 0 when no action
                   Me.ReOpenRequired = True
-                  Return New MethodResult(MethodResult.MethodResultStatus.NoRecordsAffected)
+                  Return New MethodResult(IMethodResult.MethodResultStatus.NoRecordsAffected)
                End If
                If mbIsNew Then
                   ' Only inserts need this. The insert batch fills ReturnId from
@@ -405,7 +405,7 @@ Imports DorleZa.Models
                ' @WhereId, so a record inserted here can be updated again without reopening it.
                MyBase.OldId = Me.ID
                mbIsNew = False
-               objMethodResult.Result = MethodResult.MethodResultStatus.Success
+               objMethodResult.Result = IMethodResult.MethodResultStatus.Success
             Catch ex As Exception
                objMethodResult = New MethodResult("Error Saving Pallet Treatment Type", ex)
             End Try
@@ -425,9 +425,9 @@ Imports DorleZa.Models
             Dim providerResult As New MethodResult
             With providerResult
                If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, .ErrorMessage) Then
-                  .Result = MethodResult.MethodResultStatus.Success
+                  .Result = IMethodResult.MethodResultStatus.Success
                Else
-                  .Result = MethodResult.MethodResultStatus.Failed
+                  .Result = IMethodResult.MethodResultStatus.Failed
                End If
                Return (providerResult)
             End With
@@ -442,7 +442,7 @@ Imports DorleZa.Models
                   If Not RecordExists(objectFilter) Then
                      AddNew()
                      objResult = SaveRecord(False)
-                     If objResult.Result <> MethodResult.MethodResultStatus.Success Then
+                     If objResult.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return objResult
                      End If
                   End If
@@ -453,7 +453,7 @@ Imports DorleZa.Models
                   If RecordExists(objectFilter) Then
                      Me.EnforceDelete = True
                      objResult = DeleteRecordsByFilterArguments(objectFilter, False, True)
-                     If objResult.Result <> MethodResult.MethodResultStatus.Success Then
+                     If objResult.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return objResult
                      End If
                   End If
@@ -461,7 +461,7 @@ Imports DorleZa.Models
             End With
 
 
-            Return New MethodResult(MethodResult.MethodResultStatus.Success)
+            Return New MethodResult(IMethodResult.MethodResultStatus.Success)
       End Select
    End Function
 
@@ -604,7 +604,7 @@ Imports DorleZa.Models
       ' Equals matches only a boxed Integer 0. A zero of another type goes on to OpenRecord,
       ' and Nothing throws before this test.
       If value.Equals(0) Then
-         Return (New MethodResult(MethodResult.MethodResultStatus.NoDataFound, "Unable to delete " & ClassNameAsWords & " & record where PalletTreatmentTypeId has not been specified."))
+         Return (New MethodResult(IMethodResult.MethodResultStatus.NoDataFound, "Unable to delete " & ClassNameAsWords & " & record where PalletTreatmentTypeId has not been specified."))
       End If
 
       Dim result As IMethodResult
@@ -615,9 +615,9 @@ Imports DorleZa.Models
                If broadCastEvents Then
                   Me.Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, ID)
                End If
-               result.Result = MethodResult.MethodResultStatus.Success
+               result.Result = IMethodResult.MethodResultStatus.Success
             Else
-               result.Result = MethodResult.MethodResultStatus.Failed
+               result.Result = IMethodResult.MethodResultStatus.Failed
             End If
             Return (result)
 
@@ -629,20 +629,20 @@ Imports DorleZa.Models
                ' already earlier than the server's current time reports success unchanged,
                ' unless EnforceDelete is set.
                If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And EnforceDelete = False Then
-                  Return New MethodResult(MethodResult.MethodResultStatus.Success)   '    already marked as deleted
+                  Return New MethodResult(IMethodResult.MethodResultStatus.Success)   '    already marked as deleted
                End If
-               If result.Result <> MethodResult.MethodResultStatus.Success Then        ' test this afterwards as it may throw an error if already marked as deleted
+               If result.Result <> IMethodResult.MethodResultStatus.Success Then        ' test this afterwards as it may throw an error if already marked as deleted
                   Return (result)
                End If
 
                ' True here means warnings never block a delete on this path. The order is:
                ' checks, then children, then the delete command, then audit and broadcast.
                result = DeleteRecordOK(value, True)
-               If result.Result <> MethodResult.MethodResultStatus.Success Then
+               If result.Result <> IMethodResult.MethodResultStatus.Success Then
                   Return (result)
                End If
                result = DeleteChildren(CType(value, Integer), broadCastEvents, ignoreWarnings)
-               If result.Result <> MethodResult.MethodResultStatus.Success Then
+               If result.Result <> IMethodResult.MethodResultStatus.Success Then
                   Return (result)
                End If
 
@@ -663,7 +663,7 @@ Imports DorleZa.Models
                If broadCastEvents Then
                   Me.Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, value)
                End If
-               Return (New MethodResult(MethodResult.MethodResultStatus.Success))   'not a programme error if record is not found
+               Return (New MethodResult(IMethodResult.MethodResultStatus.Success))   'not a programme error if record is not found
             Catch ex As Exception
                ' A SqlException with this ErrorCode is reported through the foreign key message
                ' helper, so the user sees which reference blocks the delete.
@@ -682,14 +682,14 @@ Imports DorleZa.Models
    ''' it already holds.
    ''' </summary>
    Public Overrides Function DeleteRecordOK(ByVal value As Object, ByVal ignoreWarnings As Boolean) As Torvovia.Interfaces.IMethodResult
-      Dim objMethodResult As New Torvovia.Core.MethodResult(MethodResult.MethodResultStatus.NoDataFound)
+      Dim objMethodResult As New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.NoDataFound)
 
       Select Case mSysArgs.ClientType
          Case ISystemArguments.ClientTypeIndex.ClientSide, ISystemArguments.ClientTypeIndex.ServerSide
             If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, objMethodResult.ErrorMessage, objMethodResult.WarningMessage, ignoreWarnings) Then
-               objMethodResult.Result = MethodResult.MethodResultStatus.Success
+               objMethodResult.Result = IMethodResult.MethodResultStatus.Success
             Else
-               objMethodResult.Result = MethodResult.MethodResultStatus.NoDataFound
+               objMethodResult.Result = IMethodResult.MethodResultStatus.NoDataFound
             End If
             Return (objMethodResult)
 
@@ -701,14 +701,14 @@ Imports DorleZa.Models
             End If
 
             If ignoreWarnings Then
-               Return New MethodResult(MethodResult.MethodResultStatus.Success)
+               Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
 
             If Len(objMethodResult.WarningMessage) > 0 Then
                Return (objMethodResult)
             End If
 
-            objMethodResult.Result = MethodResult.MethodResultStatus.Success
+            objMethodResult.Result = IMethodResult.MethodResultStatus.Success
             Return objMethodResult
       End Select
    End Function
@@ -728,7 +728,7 @@ Imports DorleZa.Models
 
    Protected Overrides Function DeleteChildren(ByVal value As Object, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As Torvovia.Interfaces.IMethodResult
       Try
-         Return (New MethodResult(MethodResult.MethodResultStatus.Success))
+         Return (New MethodResult(IMethodResult.MethodResultStatus.Success))
       Catch ex As Exception
          Return New MethodResult("Error deleting child records for Pallet Treatment Type", ex)
       End Try
@@ -756,7 +756,7 @@ Imports DorleZa.Models
          Dim cTmp As New PalletTreatmentType(mSysArgs, mDbTransaction)
 
          Dim result As Torvovia.Interfaces.IMethodResult = cTmp.OpenRecord(value)
-         If result.Result <> MethodResult.MethodResultStatus.Success Then
+         If result.Result <> IMethodResult.MethodResultStatus.Success Then
             Throw New ApplicationException(result.ErrorMessage)
          End If
 
@@ -768,7 +768,7 @@ Imports DorleZa.Models
          ' A full save runs validation, so reactivation fails if the duplicate check finds
          ' another record that has the same code.
          result = cTmp.SaveRecord()
-         If result.Result <> MethodResult.MethodResultStatus.Success Then
+         If result.Result <> IMethodResult.MethodResultStatus.Success Then
             Throw New ApplicationException(result.ErrorMessage)
          End If
 

@@ -78,7 +78,7 @@ Public Class PalletiseMode
                 Return CType(GetFilterValue(Of Integer)(PalletiseMode.TABLE_NAME, "PalletiseModeId", Nothing), Integer)
             End Get
             Set(ByVal Value As Integer)
-                SetFilter(PalletiseMode.TABLE_NAME, "PalletiseModeId", Data.DbType.Int32, Value, arithOperator)
+                SetFilter(PalletiseMode.TABLE_NAME, "PalletiseModeId", Global.System.Data.DbType.Int32, Value, arithOperator)
             End Set
         End Property
 
@@ -87,7 +87,7 @@ Public Class PalletiseMode
                 Return CType(GetFilterValue(Of String)(PalletiseMode.TABLE_NAME, "PalletiseModeCode", ""), String)
             End Get
             Set(ByVal Value As String)
-                SetFilter(PalletiseMode.TABLE_NAME, "PalletiseModeCode", Data.DbType.String, Value, arithOperator)
+                SetFilter(PalletiseMode.TABLE_NAME, "PalletiseModeCode", Global.System.Data.DbType.String, Value, arithOperator)
             End Set
         End Property
 
@@ -99,7 +99,7 @@ Public Class PalletiseMode
                 Return CType(GetFilterValue(Of String)(PalletiseMode.TABLE_NAME, PalletiseMode.DISPLAY_FIELDNAME, ""), String)
             End Get
             Set(ByVal Value As String)
-                SetFilter(PalletiseMode.TABLE_NAME, PalletiseMode.DISPLAY_FIELDNAME, Data.DbType.String, Value, arithOperator)
+                SetFilter(PalletiseMode.TABLE_NAME, PalletiseMode.DISPLAY_FIELDNAME, Global.System.Data.DbType.String, Value, arithOperator)
             End Set
         End Property
 
@@ -108,7 +108,7 @@ Public Class PalletiseMode
                 Return CType(GetFilterValue(Of Date)(PalletiseMode.TABLE_NAME, "DeletedDate", Nothing), Date)
             End Get
             Set(ByVal Value As Date)
-                SetFilter(PalletiseMode.TABLE_NAME, "DeletedDate", Data.DbType.DateTime, Value, arithOperator)
+                SetFilter(PalletiseMode.TABLE_NAME, "DeletedDate", Global.System.Data.DbType.DateTime, Value, arithOperator)
             End Set
         End Property
         Public Sub DeletedDateRangeSet(fromDate As Date, toDate As Date)
@@ -120,7 +120,7 @@ Public Class PalletiseMode
                 Return CType(GetFilterValue(Of Date)(PalletiseMode.TABLE_NAME, "CreatedDateTime", Nothing), Date)
             End Get
             Set(ByVal Value As Date)
-                SetFilter(PalletiseMode.TABLE_NAME, "CreatedDateTime", Data.DbType.DateTime, Value, arithOperator)
+                SetFilter(PalletiseMode.TABLE_NAME, "CreatedDateTime", Global.System.Data.DbType.DateTime, Value, arithOperator)
             End Set
         End Property
         Public Sub CreatedDateTimeRangeSet(fromDate As Date, toDate As Date)
@@ -135,7 +135,7 @@ Public Class PalletiseMode
                 Return CType(GetFilterValue(Of Byte())(PalletiseMode.TABLE_NAME, "ConcurTimeStamp", Nothing), Byte())
             End Get
             Set(ByVal Value As Byte())
-                SetFilter(PalletiseMode.TABLE_NAME, "ConcurTimeStamp", Data.DbType.Binary, Value, arithOperator)
+                SetFilter(PalletiseMode.TABLE_NAME, "ConcurTimeStamp", Global.System.Data.DbType.Binary, Value, arithOperator)
             End Set
         End Property
 

@@ -6,7 +6,6 @@ Imports System.Text
 Imports System.Data.SqlClient
 Imports System.Runtime.Serialization
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IObjectEvents
 Imports Torvovia.Core
 Imports DorleZa.Interfaces
 Imports Torvovia.CoolstoreMap
@@ -152,7 +151,7 @@ Public Class PaymentAccountOperationalCost
         End Set
     End Property
 
-    <DisplayName("Payment Account"), RadPropertyKey(TABLE_NAME, DISPLAY_FIELDNAME), Required(ErrorMessage:="Payment Account is required"), UIHint("DDLPaymentAccounts"), RadListFilter(True, 0)>
+    <ComponentModel.DisplayName("Payment Account"), RadPropertyKey(TABLE_NAME, DISPLAY_FIELDNAME), Required(ErrorMessage:="Payment Account is required"), UIHint("DDLPaymentAccounts"), RadListFilter(True, 0)>
     Public Property PaymentAccountId() As Integer
         Get
             Return mDataRow.Item(PaymentAccountOperationalCost.DISPLAY_FIELDNAME)
@@ -194,7 +193,7 @@ Public Class PaymentAccountOperationalCost
         End Get
     End Property
 
-    <DisplayName("Operational Cost Type"), RadPropertyKey(TABLE_NAME, "SundryCostTypeId"), Required(ErrorMessage:="Operational Cost Type is required"), UIHint("DDLSundryCostTypes"), RadListFilter(True, 0)> _
+    <ComponentModel.DisplayName("Operational Cost Type"), RadPropertyKey(TABLE_NAME, "SundryCostTypeId"), Required(ErrorMessage:="Operational Cost Type is required"), UIHint("DDLSundryCostTypes"), RadListFilter(True, 0)> _
     Public Property SundryCostTypeId() As Integer
         Get
             Return mDataRow.Item("SundryCostTypeId")
@@ -233,7 +232,7 @@ Public Class PaymentAccountOperationalCost
         End Get
     End Property
 
-    <DisplayName("Quantity"), RadPropertyKey(TABLE_NAME, "Quantity"), StringLength(12)> _
+    <ComponentModel.DisplayName("Quantity"), RadPropertyKey(TABLE_NAME, "Quantity"), StringLength(12)> _
     Public Property Quantity() As Decimal
         Get
             Return mDataRow.Item("Quantity")
@@ -244,7 +243,7 @@ Public Class PaymentAccountOperationalCost
         End Set
     End Property
 
-    <DisplayName("Rate"), RadPropertyKey(TABLE_NAME, "Rate"), StringLength(12)> _
+    <ComponentModel.DisplayName("Rate"), RadPropertyKey(TABLE_NAME, "Rate"), StringLength(12)> _
     Public Property Rate() As Decimal
         Get
             Return mDataRow.Item("Rate")
@@ -255,7 +254,7 @@ Public Class PaymentAccountOperationalCost
         End Set
     End Property
 
-    <DisplayName("Gst Applicable"), RadPropertyKey(TABLE_NAME, "GstApplicable"), UIHint("CheckBox")> _
+    <ComponentModel.DisplayName("Gst Applicable"), RadPropertyKey(TABLE_NAME, "GstApplicable"), UIHint("CheckBox")> _
     Public Property GstApplicable() As Boolean
         Get
             Return mDataRow.Item("GstApplicable")
@@ -266,7 +265,7 @@ Public Class PaymentAccountOperationalCost
         End Set
     End Property
 
-    <DisplayName("Deleted Date"), RadPropertyKey(TABLE_NAME, "DeletedDate"), DisplayFormat(DataFormatString:="{0:dd/MM/yy}")> _
+    <ComponentModel.DisplayName("Deleted Date"), RadPropertyKey(TABLE_NAME, "DeletedDate"), DisplayFormat(DataFormatString:="{0:dd/MM/yy}")> _
     Public Property DeletedDate() As Date
         Get
             Return mDataRow.Item("DeletedDate")
@@ -282,7 +281,7 @@ Public Class PaymentAccountOperationalCost
         End Set
     End Property
 
-    <DisplayName("Created Date Time"), RadPropertyKey(TABLE_NAME, "CreatedDateTime"), DisplayFormat(DataFormatString:="{0:dd/MM/yy}")> _
+    <ComponentModel.DisplayName("Created Date Time"), RadPropertyKey(TABLE_NAME, "CreatedDateTime"), DisplayFormat(DataFormatString:="{0:dd/MM/yy}")> _
     Public ReadOnly Property CreatedDateTime() As Date
         Get
             ' This column has no default in mDataTableInit, so a row that never went through
@@ -295,7 +294,7 @@ Public Class PaymentAccountOperationalCost
         End Get
     End Property
 
-    <DisplayName("Concur Time Stamp"), RadPropertyKey(TABLE_NAME, "ConcurTimeStamp"), UIHint("HiddenInput")>
+    <ComponentModel.DisplayName("Concur Time Stamp"), RadPropertyKey(TABLE_NAME, "ConcurTimeStamp"), UIHint("HiddenInput")>
     Public Overrides Property ConcurTimeStamp() As Byte()
         Get
             If IsDBNull(mDataRow.Item("ConcurTimeStamp")) Then

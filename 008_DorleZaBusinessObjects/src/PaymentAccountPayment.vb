@@ -157,10 +157,10 @@ Public Const TABLE_NAME As String = "[dbo].[PaymentAccountPayment]"
 
 '''<summary>Remarks  - The unique identification number</summary>
 <System.ComponentModel.DisplayNameAttribute("Payment Run"),  _
- Torvovia.Interfaces.RadPropertyKeyAttribute(PaymentAccountPayment.TABLE_NAME, "PaymentRunId"),  _
+ Torvovia.Interfaces.RadPropertyKey(PaymentAccountPayment.TABLE_NAME, "PaymentRunId"),  _
  System.ComponentModel.DataAnnotations.RequiredAttribute(ErrorMessage:="Payment Run is required"),  _
  System.ComponentModel.DataAnnotations.UIHintAttribute("DDLPaymentRuns"),  _
- Torvovia.Interfaces.RadListFilterAttributeAttribute(true, 0)>  _
+ Torvovia.Interfaces.RadListFilterAttribute(true, 0)>  _
 Public Property [PaymentRunId]() As Integer
     Get
         Return CType(Me.mDataRow(PaymentAccountPayment.DISPLAY_FIELDNAME), Integer)
@@ -200,7 +200,7 @@ End Property
 
 '''<summary>Remarks  - The date when the payment run was made</summary>
 <System.ComponentModel.DisplayNameAttribute("Payment Date"),  _
- Torvovia.Interfaces.RadPropertyKeyAttribute(PaymentAccountPayment.TABLE_NAME, "PaymentDate"),  _
+ Torvovia.Interfaces.RadPropertyKey(PaymentAccountPayment.TABLE_NAME, "PaymentDate"),  _
  System.ComponentModel.DataAnnotations.DisplayFormatAttribute(DataFormatString:="{0:dd/MM/yy}"),  _
  System.ComponentModel.DataAnnotations.RequiredAttribute(ErrorMessage:="Payment Date is required")>  _
 Public Property [PaymentDate]() As Date
@@ -214,10 +214,10 @@ End Property
 
 '''<summary>Remarks  - The unique identification number</summary>
 <System.ComponentModel.DisplayNameAttribute("Payment Type"),  _
- Torvovia.Interfaces.RadPropertyKeyAttribute(PaymentAccountPayment.TABLE_NAME, "PaymentTypeId"),  _
+ Torvovia.Interfaces.RadPropertyKey(PaymentAccountPayment.TABLE_NAME, "PaymentTypeId"),  _
  System.ComponentModel.DataAnnotations.RequiredAttribute(ErrorMessage:="Payment Type is required"),  _
  System.ComponentModel.DataAnnotations.UIHintAttribute("DDLPaymentTypes"),  _
- Torvovia.Interfaces.RadListFilterAttributeAttribute(true, 0)>  _
+ Torvovia.Interfaces.RadListFilterAttribute(true, 0)>  _
 Public Property [PaymentTypeId]() As Integer
     Get
         Return CType(Me.mDataRow("PaymentTypeId"), Integer)
@@ -255,10 +255,10 @@ End Property
 
 '''<summary>Remarks  - The unique identification number</summary>
 <System.ComponentModel.DisplayNameAttribute("Payment Group"),  _
- Torvovia.Interfaces.RadPropertyKeyAttribute(PaymentAccountPayment.TABLE_NAME, "PaymentGroupId"),  _
+ Torvovia.Interfaces.RadPropertyKey(PaymentAccountPayment.TABLE_NAME, "PaymentGroupId"),  _
  System.ComponentModel.DataAnnotations.RequiredAttribute(ErrorMessage:="Payment Group is required"),  _
  System.ComponentModel.DataAnnotations.UIHintAttribute("DDLPaymentGroups"),  _
- Torvovia.Interfaces.RadListFilterAttributeAttribute(true, 0)>  _
+ Torvovia.Interfaces.RadListFilterAttribute(true, 0)>  _
 Public Property [PaymentGroupId]() As Integer
     Get
         Return CType(Me.mDataRow("PaymentGroupId"), Integer)
@@ -296,10 +296,10 @@ End Property
 
 '''<summary>Remarks  - The unique identification number</summary>
 <System.ComponentModel.DisplayNameAttribute("Payment Status"),  _
- Torvovia.Interfaces.RadPropertyKeyAttribute(PaymentAccountPayment.TABLE_NAME, "PaymentStatusId"),  _
+ Torvovia.Interfaces.RadPropertyKey(PaymentAccountPayment.TABLE_NAME, "PaymentStatusId"),  _
  System.ComponentModel.DataAnnotations.RequiredAttribute(ErrorMessage:="Payment Status is required"),  _
  System.ComponentModel.DataAnnotations.UIHintAttribute("DDLPaymentStatuss"),  _
- Torvovia.Interfaces.RadListFilterAttributeAttribute(true, 0)>  _
+ Torvovia.Interfaces.RadListFilterAttribute(true, 0)>  _
 Public Property [PaymentStatusId]() As Integer
     Get
         Return CType(Me.mDataRow("PaymentStatusId"), Integer)
@@ -337,7 +337,7 @@ End Property
 
 '''<summary>Remarks  - Date at which this record was marked as deleted.</summary>
 <System.ComponentModel.DisplayNameAttribute("Deleted Date"),  _
- Torvovia.Interfaces.RadPropertyKeyAttribute(PaymentAccountPayment.TABLE_NAME, "DeletedDate"),  _
+ Torvovia.Interfaces.RadPropertyKey(PaymentAccountPayment.TABLE_NAME, "DeletedDate"),  _
  System.ComponentModel.DataAnnotations.DisplayFormatAttribute(DataFormatString:="{0:dd/MM/yy}")>  _
 Public Property [DeletedDate]() As Date
     Get
@@ -356,7 +356,7 @@ Public Property [DeletedDate]() As Date
 End Property
 
 <System.ComponentModel.DisplayNameAttribute("Created Date Time"),  _
- Torvovia.Interfaces.RadPropertyKeyAttribute(PaymentAccountPayment.TABLE_NAME, "CreatedDateTime"),  _
+ Torvovia.Interfaces.RadPropertyKey(PaymentAccountPayment.TABLE_NAME, "CreatedDateTime"),  _
  System.ComponentModel.DataAnnotations.DisplayFormatAttribute(DataFormatString:="{0:dd/MM/yy}")>  _
 Public ReadOnly Property [CreatedDateTime]() As Date
     Get
@@ -369,7 +369,7 @@ End Property
 
 '''<summary>Remarks - Used to hold the Concur Time Stamp of the data</summary>
 <System.ComponentModel.DisplayNameAttribute("Concur Time Stamp"),  _
- Torvovia.Interfaces.RadPropertyKeyAttribute(PaymentAccountPayment.TABLE_NAME, "ConcurTimeStamp"),  _
+ Torvovia.Interfaces.RadPropertyKey(PaymentAccountPayment.TABLE_NAME, "ConcurTimeStamp"),  _
  System.ComponentModel.DataAnnotations.UIHintAttribute("HiddenInput")>  _
 Public Overrides Property [ConcurTimeStamp]() As Byte()
     Get
@@ -386,7 +386,7 @@ End Property
 
 '''<summary>Remarks  - A link to the Supplier associated with the payment</summary>
 <System.ComponentModel.DisplayNameAttribute("Filter Supplier"),  _
- Torvovia.Interfaces.RadPropertyKeyAttribute(PaymentAccountPayment.TABLE_NAME, "FilterSupplierId"),  _
+ Torvovia.Interfaces.RadPropertyKey(PaymentAccountPayment.TABLE_NAME, "FilterSupplierId"),  _
  System.ComponentModel.DataAnnotations.UIHintAttribute("DDLSuppliers")>  _
 Public Property [FilterSupplierId]() As Integer
     Get
@@ -425,7 +425,7 @@ End Property
 
 '''<summary>Remarks  - A link to the Planting Season associated with the payment</summary>
 <System.ComponentModel.DisplayNameAttribute("Filter Planting Season"),  _
- Torvovia.Interfaces.RadPropertyKeyAttribute(PaymentAccountPayment.TABLE_NAME, "FilterPlantingSeasonId"),  _
+ Torvovia.Interfaces.RadPropertyKey(PaymentAccountPayment.TABLE_NAME, "FilterPlantingSeasonId"),  _
  System.ComponentModel.DataAnnotations.UIHintAttribute("DDLSeasons")>  _
 Public Property [FilterPlantingSeasonId]() As Integer
     Get
@@ -464,7 +464,7 @@ End Property
 
 '''<summary>Remarks  - A link to the Produce associated with the produce account detail</summary>
 <System.ComponentModel.DisplayNameAttribute("Filter Produce"),  _
- Torvovia.Interfaces.RadPropertyKeyAttribute(PaymentAccountPayment.TABLE_NAME, "FilterProduceId"),  _
+ Torvovia.Interfaces.RadPropertyKey(PaymentAccountPayment.TABLE_NAME, "FilterProduceId"),  _
  System.ComponentModel.DataAnnotations.UIHintAttribute("DDLProduces")>  _
 Public Property [FilterProduceId]() As Integer
     Get
@@ -503,7 +503,7 @@ End Property
 
 '''<summary>Remarks  - A link to the Variety associated with the produce account detail</summary>
 <System.ComponentModel.DisplayNameAttribute("Filter Variety"),  _
- Torvovia.Interfaces.RadPropertyKeyAttribute(PaymentAccountPayment.TABLE_NAME, "FilterVarietyId"),  _
+ Torvovia.Interfaces.RadPropertyKey(PaymentAccountPayment.TABLE_NAME, "FilterVarietyId"),  _
  System.ComponentModel.DataAnnotations.UIHintAttribute("DDLVarietys")>  _
 Public Property [FilterVarietyId]() As Integer
     Get
@@ -542,7 +542,7 @@ End Property
 
 '''<summary>Remarks  - A link to the Sub-Variety associated with the produce account detail</summary>
 <System.ComponentModel.DisplayNameAttribute("Filter Sub Variety"),  _
- Torvovia.Interfaces.RadPropertyKeyAttribute(PaymentAccountPayment.TABLE_NAME, "FilterSubVarietyId"),  _
+ Torvovia.Interfaces.RadPropertyKey(PaymentAccountPayment.TABLE_NAME, "FilterSubVarietyId"),  _
  System.ComponentModel.DataAnnotations.UIHintAttribute("DDLSubVarietys")>  _
 Public Property [FilterSubVarietyId]() As Integer
     Get
@@ -590,7 +590,7 @@ End Sub
 
 '''<summary>Remarks - Used to filter which records are included in filter drop downs and lists.</summary>
 <System.ComponentModel.DisplayNameAttribute("Filter Receipted Date From"),  _
- Torvovia.Interfaces.RadPropertyKeyAttribute(PaymentAccountPayment.TABLE_NAME, "FilterReceiptedDateFrom"),  _
+ Torvovia.Interfaces.RadPropertyKey(PaymentAccountPayment.TABLE_NAME, "FilterReceiptedDateFrom"),  _
  System.ComponentModel.DataAnnotations.DisplayFormatAttribute(DataFormatString:="{0:dd/MM/yy}")>  _
 Public Property [FilterReceiptedDateFrom]() As Date
     Get
@@ -603,7 +603,7 @@ End Property
 
 '''<summary>Remarks - Used to filter which records are included in filter drop downs and lists.</summary>
 <System.ComponentModel.DisplayNameAttribute("Filter Receipted Date To"),  _
- Torvovia.Interfaces.RadPropertyKeyAttribute(PaymentAccountPayment.TABLE_NAME, "FilterReceiptedDateTo"),  _
+ Torvovia.Interfaces.RadPropertyKey(PaymentAccountPayment.TABLE_NAME, "FilterReceiptedDateTo"),  _
  System.ComponentModel.DataAnnotations.DisplayFormatAttribute(DataFormatString:="{0:dd/MM/yy}")>  _
 Public Property [FilterReceiptedDateTo]() As Date
     Get
@@ -617,7 +617,7 @@ End Property
 '''<summary>Remarks - Used to filter records that are used within the system and have no user input.
 '''         Note: internal records are recorded as 1 whilst user records are 0</summary>
 <System.ComponentModel.DisplayNameAttribute("Is Internal"),  _
- Torvovia.Interfaces.RadPropertyKeyAttribute(PaymentAccountPayment.TABLE_NAME, "IsInternal"),  _
+ Torvovia.Interfaces.RadPropertyKey(PaymentAccountPayment.TABLE_NAME, "IsInternal"),  _
  System.ComponentModel.DataAnnotations.UIHintAttribute("CheckBox")>  _
 Public Property [IsInternal]() As Boolean
     Get
@@ -631,7 +631,7 @@ End Property
 '''<summary>Remarks - Used to identify a payment as a snapshot, i.e. not a real payment for records, but a
 '''         snapshot of payments paid to a supplier</summary>
 <System.ComponentModel.DisplayNameAttribute("Is Blank"),  _
- Torvovia.Interfaces.RadPropertyKeyAttribute(PaymentAccountPayment.TABLE_NAME, "IsSnapshot"),  _
+ Torvovia.Interfaces.RadPropertyKey(PaymentAccountPayment.TABLE_NAME, "IsSnapshot"),  _
  System.ComponentModel.DataAnnotations.UIHintAttribute("CheckBox")>  _
 Public Property [IsSnapshot]() As Boolean
     Get

@@ -678,7 +678,7 @@ Public Property PaymentAdviceEmailed As Boolean
 
 		'SET DEFAULT VALUES FOR A NEW ROW -------------------
            mDataRow("CreatedDateTime") = DateTime.Now
-           mDataRow("DeletedDate") = Interfaces.Constants.EmptyDateValue
+           mDataRow("DeletedDate") = Torvovia.Interfaces.Constants.EmptyDateValue
 		Exported = False
        End Sub
 
@@ -731,7 +731,7 @@ Public Property PaymentAdviceEmailed As Boolean
            ' CInt turns Nothing into 0, so Nothing and 0 both give NoIdentitySpecified without a
            ' query.
            If CInt(value) = Nothing Then
-                Return New MethodResult(MethodResult.MethodResultStatus.NoIdentitySpecified, "Unable to open record where Id has not been specified.")
+                Return New MethodResult(IMethodResult.MethodResultStatus.NoIdentitySpecified, "Unable to open record where Id has not been specified.")
            Else
                Dim filterArgs As New FilterArguments
                With filterArgs
@@ -805,7 +805,7 @@ Public Property PaymentAdviceEmailed As Boolean
                    If errors.Count > 0 Then
                         Return New MethodResult(errors)
                    ElseIf Not Me.HasChanges Then
-                       Return New MethodResult(MethodResult.MethodResultStatus.Pass)
+                       Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
                    End If
                End Select
 
@@ -816,7 +816,7 @@ Public Property PaymentAdviceEmailed As Boolean
                    ' caller to reload before trying again.
                    If Data.ExecuteNonQuery(mSysArgs, mDbTransaction, cmd) = 0 Then
                        ReOpenRequired = True
-                       Return New MethodResult(MethodResult.MethodResultStatus.AnotherUserConflict)
+                       Return New MethodResult(IMethodResult.MethodResultStatus.AnotherUserConflict)
                    End If
 
                    ' Only an insert needs the new identity copied into the row. An update keeps
@@ -845,7 +845,7 @@ Public Property PaymentAdviceEmailed As Boolean
            Return result
 
        End Function
-       Public Overrides Function SaveCheckedListData(datObject As Interfaces.IDataObject, parentObjectTypeName As String, parentId As object, checkedValues As Object(), unCheckedValues As Object(), optionalArgument As Object) As IMethodResult
+       Public Overrides Function SaveCheckedListData(datObject As Torvovia.Interfaces.IDataObject, parentObjectTypeName As String, parentId As object, checkedValues As Object(), unCheckedValues As Object(), optionalArgument As Object) As IMethodResult
            Select Case mSysArgs.ClientType
                Case ISystemArguments.ClientTypeIndex.Wcf, ISystemArguments.ClientTypeIndex.Web
                    Dim res As New MethodResult
@@ -883,7 +883,7 @@ Public Property PaymentAdviceEmailed As Boolean
 				End If
 			Next
            End With
-           Return New MethodResult(MethodResult.MethodResultStatus.Pass)
+           Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
        End Function
 
        Public Overloads Overrides ReadOnly Property HasChanges() As Boolean
@@ -893,8 +893,8 @@ Public Property PaymentAdviceEmailed As Boolean
        End Property
 
   
-       Protected Overrides Function SaveRecordDbCommandCreate(ByRef myDb As Database, bIsInsert As Boolean) As Data.Common.DbCommand
-           Dim myDbCommand As Data.Common.DbCommand
+       Protected Overrides Function SaveRecordDbCommandCreate(ByRef myDb As Database, bIsInsert As Boolean) As Global.System.Data.Common.DbCommand
+           Dim myDbCommand As Global.System.Data.Common.DbCommand
            ' The command is chosen from mbIsNew, but the stamp direction below comes from
            ' bIsInsert. Callers pass mbIsNew for both, and a mismatch would pair an insert with
            ' an input stamp, or the reverse.
@@ -965,7 +965,7 @@ Public Property PaymentAdviceEmailed As Boolean
            return cmd
        End Function
 
-       Protected Overloads Overrides Sub SaveRecordDbCommandCreateAddParameters(ByRef myDb As Database, myDbCommand As Data.Common.DbCommand, bIsInsert As Boolean)
+       Protected Overloads Overrides Sub SaveRecordDbCommandCreateAddParameters(ByRef myDb As Database, myDbCommand As Global.System.Data.Common.DbCommand, bIsInsert As Boolean)
            myDb.AddInParameter(myDbCommand, "PaymentPoolId", DbType.Int32, PaymentPoolId)
            myDb.AddInParameter(myDbCommand, "SupplierId", DbType.Int32, SupplierId)
            myDb.AddInParameter(myDbCommand, DISPLAY_FIELDNAME, DbType.String, InvoiceNumber)
@@ -1052,7 +1052,7 @@ Public Property PaymentAdviceEmailed As Boolean
 		' Object.Equals against an Integer zero matches only a boxed Integer 0; any other
 		' value goes on to the delete.
 		If value.Equals(0) Then
-			Return New MethodResult(MethodResult.MethodResultStatus.NoIdentitySpecified, "Unable to delete " & Me.ClassNameAsWords & " & record where PaymentInvoiceId has not been specified.")
+			Return New MethodResult(IMethodResult.MethodResultStatus.NoIdentitySpecified, "Unable to delete " & Me.ClassNameAsWords & " & record where PaymentInvoiceId has not been specified.")
 		End If
 
            Select Case mSysArgs.ClientType
@@ -1073,7 +1073,7 @@ Public Property PaymentAdviceEmailed As Boolean
 			Dim result As IMethodResult = Me.OpenRecord(value)
 			' A DeletedDate earlier than the server date is treated as already deleted, and
 			' the call passes without touching the database, unless EnforceDelete is set.
-			If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(MethodResult.MethodResultStatus.Pass)
+			If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
                If result.Result <> IMethodResult.MethodResultStatus.Pass Then Return result
 			'Performs DeleteOK to confirm there are no reasons why this record cannot be deleted.
 
@@ -1097,7 +1097,7 @@ Public Property PaymentAdviceEmailed As Boolean
 			' Broadcasts the id that was passed in, which may differ from Me.ID if OpenRecord
 			' failed to load it.
 			If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.sIsDeleted, value)
-			Return New MethodResult (MethodResult.MethodResultStatus.Pass)
+			Return New MethodResult (IMethodResult.MethodResultStatus.Pass)
 		Catch ex As Exception
 			' A SqlException with this error code is reported through the shared foreign key
 			' message. Any other exception keeps its own text.
@@ -1110,7 +1110,7 @@ Public Property PaymentAdviceEmailed As Boolean
 	End Function
 
 	Public Overrides Function DeleteRecordOK(ByVal value As Object,ByVal ignoreWarnings As Boolean) As IMethodResult
-           Dim result As New MethodResult(MethodResult.MethodResultStatus.NoIdentitySpecified)
+           Dim result As New MethodResult(IMethodResult.MethodResultStatus.NoIdentitySpecified)
 
            Select Case mSysArgs.ClientType
                Case ISystemArguments.ClientTypeIndex.Wcf, ISystemArguments.ClientTypeIndex.Web
@@ -1128,7 +1128,7 @@ Public Property PaymentAdviceEmailed As Boolean
            If Len(result.ErrorMessage) > 0 Then
                Return result
            ElseIf ignoreWarnings Then
-               Return New MethodResult(MethodResult.MethodResultStatus.Pass)
+               Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
            ElseIf Len(result.WarningMessage) > 0 Then
                Return result
            Else
@@ -1181,7 +1181,7 @@ Public Property PaymentAdviceEmailed As Boolean
 			Dim deleteApprovalResult as IMethodResult = childInvoiceApproval.BulkDeleteRecordsByFilterArguments(filterArgsApproval, Me.EnforceDelete)
 			If deleteApprovalResult.Result <> IMethodResult.MethodResultStatus.Pass Then Return deleteApprovalResult
  
-			Return New MethodResult(MethodResult.MethodResultStatus.Pass)
+			Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
 		Catch ex As Exception
 			' A thrown exception becomes a failed result. Children already removed before the
 			' failure stay removed unless the caller's transaction is rolled back.
@@ -1259,7 +1259,7 @@ End Function
 				' would be matched against the empty date. The one-minute margin widens the
 				' cutoff handed to the child lists: a parent stamped 10:30 gives 10:29.
 				Dim originalDeletedDate As Date = obj.DeletedDate.AddMinutes(-1)
-				obj.DeletedDate = Interfaces.Constants.EmptyDateValue
+				obj.DeletedDate = Torvovia.Interfaces.Constants.EmptyDateValue
 				' Saving runs full validation, so a reactivated invoice whose number now
 				' clashes with an active one fails here with the duplicate message, and its
 				' children stay deleted.

@@ -2,7 +2,7 @@ Option Strict On
 
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 Imports System.ComponentModel
 Imports System.Data.Common
 Imports System.ComponentModel.DataAnnotations

@@ -1,7 +1,7 @@
 Imports System.Text
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 Imports System.Data
 Imports System.Data.Common
 Imports Microsoft.Practices.EnterpriseLibrary.Data

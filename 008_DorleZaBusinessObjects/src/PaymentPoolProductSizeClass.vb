@@ -392,10 +392,10 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         End If
 
         Select Case mSysArgs.ClientType
-            ' Windows and Web clients never touch the database from here. The remote data
+            ' WCF and Web clients never touch the database from here. The remote data
             ' provider does the work, and events are broadcast only when it succeeds. All
             ' other client types validate and save directly.
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
                 Dim result As New MethodResult()
                 If mSysArgs.DalvaVanProvider.SaveRecordData(CType(Me, IDataObject), result.ErrorMessage) Then
                     If broadCastEvents Then
@@ -487,7 +487,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
         Select Case mSysArgs.ClientType
 
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
 
                 Dim result As New MethodResult()
                 If mSysArgs.DalvaVanProvider.SaveCheckedListData(CType(Me, IDataObject), parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, result.ErrorMessage) Then
@@ -676,7 +676,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
         Select Case mSysArgs.ClientType
 
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
 
                 Dim result As IMethodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
@@ -764,7 +764,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
         Select Case mSysArgs.ClientType
 
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
 
                 If mSysArgs.DalvaVanProvider.DeleteRecordOK(CType(Me, IDataObject), value, bMethodResult.ErrorMessage, bMethodResult.WarningMessage, ignoreWarnings) Then
                     bMethodResult.Result = IMethodResult.MethodResultStatus.Success
@@ -925,7 +925,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
     Public Overrides Function ListAsDataTable(filterArgs As IFilterArguments) As DataTable
         Select Case mSysArgs.ClientType
 
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
                 Return mSysArgs.DalvaVanProvider.ListAsDataTable(CType(Me, IDataObject), filterArgs)
 
             Case Else
@@ -1034,7 +1034,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
         Select Case mSysArgs.ClientType
 
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
                 Return mSysArgs.DalvaVanProvider.FetchDataSet(CType(Me, IDataObject), fetchName, filterArgs)
 
             Case Else
@@ -1055,7 +1055,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
         Select Case mSysArgs.ClientType
 
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, IDataObject), methodName, szData, errmsg)
 
             Case Else
@@ -1079,7 +1079,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
         Select Case mSysArgs.ClientType
 
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, IDataObject), fetchName, dsData, errMsg)
 
             Case Else

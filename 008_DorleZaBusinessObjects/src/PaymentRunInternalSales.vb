@@ -548,11 +548,11 @@ Public Class PaymentRunInternalSales
         Else
             SoftAction = IObjectEvents.zalbeRexAction.EditCommitted
         End If
-        ' Web and Windows clients hand the save to DalvaVanProvider. Every other client type
+        ' Web and WCF clients hand the save to DalvaVanProvider. Every other client type
         ' validates and writes to SQL Server here.
         Select Case mSysArgs.ClientType
             'Passing the save through to the windows server
-            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Dim saveResult As New MethodResult
                 ' Whether ErrorMessage is a field or a property, VB writes the provider's message
                 ' back into it after the ByRef call.
@@ -642,7 +642,7 @@ Public Class PaymentRunInternalSales
                                                 , ByVal optionalArgument As Object) As IMethodResult
         Select Case mSysArgs.ClientType
             'Passing the save through to the windows server
-            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, result.ErrorMessage) Then
                     result.Result = IMethodResult.MethodResultStatus.Successful
@@ -888,7 +888,7 @@ Public Class PaymentRunInternalSales
         End If
         Select Case mSysArgs.ClientType
             'Passing the save through to the windows server
-            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteCommitted, ID)
@@ -950,7 +950,7 @@ Public Class PaymentRunInternalSales
         Dim Result As MethodResult = New MethodResult(IMethodResult.MethodResultStatus.NotPermitted)
         Select Case mSysArgs.ClientType
             'Passing the save through to the windows server
-            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, Result.ErrorMessage, Result.WarningMessage, ignoreWarnings) Then
                     Result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -1112,7 +1112,7 @@ Public Class PaymentRunInternalSales
     Public Overrides Function ListAsDataTable(ByVal filterArgs As IFilterArguments) As System.Data.DataTable
         Select Case mSysArgs.ClientType
             'Passing the save through to the windows server
-            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
                 'Saving data directly to mssql from the current client
             Case Else
@@ -1219,7 +1219,7 @@ Public Class PaymentRunInternalSales
     Public Overrides Function FetchDataSet(ByVal fetchName As String, ByVal filterArgs As IFilterArguments) As System.Data.DataSet
         Select Case mSysArgs.ClientType
             'Passing the save through to the windows server
-            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
                 'Saving data directly to mssql from the current client
             Case Else
@@ -1237,7 +1237,7 @@ Public Class PaymentRunInternalSales
     Public Overrides Function PerformGenericOperation(ByVal methodName As String, ByVal szData As String, ByRef errmsg As String) As Boolean
         Select Case mSysArgs.ClientType
             'Passing the save through to the windows server
-            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
                 'Saving data directly to mssql from the current client
             Case Else
@@ -1251,7 +1251,7 @@ Public Class PaymentRunInternalSales
     Public Overrides Function PerformGenericOperation(ByVal fetchName As String, ByVal dsData As System.Data.DataSet, ByRef errMsg As String) As Boolean
         Select Case mSysArgs.ClientType
             'Passing the save through to the windows server
-            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
                 'Saving data directly to mssql from the current client
             Case Else

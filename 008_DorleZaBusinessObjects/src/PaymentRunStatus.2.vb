@@ -1,4 +1,3 @@
 Partial Public Class PaymentRunStatus
-    Inherits PaymentRunStatusBase
 
 End Class

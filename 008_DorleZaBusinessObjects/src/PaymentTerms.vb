@@ -919,7 +919,7 @@ RadPropertyKey(TABLE_NAME,
         Return DeleteRecord(value, True, False)
 
     End Function
-    Public Overrides Function DeleteRecord(value As Object, ignoreWarnings As Boolean) As IMethodResult
+    Public Overloads Function DeleteRecord(value As Object, ignoreWarnings As Boolean) As IMethodResult
 
         Return DeleteRecord(value, True, ignoreWarnings)
 

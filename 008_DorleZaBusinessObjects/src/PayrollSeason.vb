@@ -1,6 +1,6 @@
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IObjectEvents
+Imports zalbeRexAction = Torvovia.Interfaces.IObjectEvents.zalbeRexAction
 Imports System
 Imports System.Collections.Generic
 Imports System.ComponentModel

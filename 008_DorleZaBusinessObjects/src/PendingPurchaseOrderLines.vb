@@ -2,8 +2,8 @@ Imports System.Data.Common
 Imports DorleZa.Interfaces
 Imports DorleZa.Models
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
-Imports Torvovia.Interfaces.IObjectEvents
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
+Imports zalbeRexAction = Torvovia.Interfaces.IObjectEvents.zalbeRexAction
 Imports DorleZa.DapperObjects
 Imports Torvovia.Core
 

@@ -10,8 +10,7 @@ Imports DorleZa.RegistryWrappers
 Imports Torvovia.CoolstoreMap
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
-Imports Torvovia.Interfaces.IObjectEvents
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 
 <DataContract()>
 Public Class Picker

@@ -350,7 +350,7 @@ Public Class PlantingStatus
     Public Overrides Function OpenRecord(ByVal value As Object) As IMethodResult
         'IDataObject'
         If CType(value, Integer) = 0 Then
-            Return New MethodResult(MethodResult.MethodResultStatus.Failed, "Unable to open record where Id has not been specified.")
+            Return New MethodResult(IMethodResult.MethodResultStatus.Failed, "Unable to open record where Id has not been specified.")
         End If
 
         Dim filterArgs As New FilterArguments
@@ -419,9 +419,9 @@ Public Class PlantingStatus
                     If broadCastEvents Then
                         Broadcast(saveActionIndex, ID)
                     End If
-                    saveStatus.Result = MethodResult.MethodResultStatus.Successful
+                    saveStatus.Result = IMethodResult.MethodResultStatus.Successful
                 Else
-                    saveStatus.Result = MethodResult.MethodResultStatus.PermissionError
+                    saveStatus.Result = IMethodResult.MethodResultStatus.PermissionError
                 End If
                 Return saveStatus
         End Select
@@ -445,7 +445,7 @@ Public Class PlantingStatus
         ' errors. An unchanged valid record returns success without touching the database, the
         ' audit or the event broadcast.
         If Not HasChanges Then
-            Return New MethodResult(MethodResult.MethodResultStatus.Successful)
+            Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
         End If
 
         Try
@@ -464,7 +464,7 @@ Public Class PlantingStatus
             If rowsAffected = 0 Then
                 ' Record does not exist - possibly updated by different user
                 ReOpenRequired = True
-                Return New MethodResult(MethodResult.MethodResultStatus.RecordHasBeenUpdatedByAnotherUser)
+                Return New MethodResult(IMethodResult.MethodResultStatus.RecordHasBeenUpdatedByAnotherUser)
             Else
                 If mbIsNew Then
                     ' The identity is copied into the row before the audit and broadcast
@@ -494,7 +494,7 @@ Public Class PlantingStatus
             OldId = ID
             mbIsNew = False
 
-            myMethodResult.Result = MethodResult.MethodResultStatus.Successful
+            myMethodResult.Result = IMethodResult.MethodResultStatus.Successful
         Catch ex As Exception
             ' Database and audit errors are returned as a failed result rather than thrown, so
             ' callers must check Result.
@@ -510,9 +510,9 @@ Public Class PlantingStatus
                 Dim saveStatus As New MethodResult()
                 Dim bSaveOK = mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, saveStatus.ErrorMessage)
                 If bSaveOK Then
-                    saveStatus.Result = MethodResult.MethodResultStatus.Successful
+                    saveStatus.Result = IMethodResult.MethodResultStatus.Successful
                 Else
-                    saveStatus.Result = MethodResult.MethodResultStatus.PermissionError
+                    saveStatus.Result = IMethodResult.MethodResultStatus.PermissionError
                 End If
                 Return saveStatus
         End Select
@@ -530,7 +530,7 @@ Public Class PlantingStatus
                     'Insert New Record
                     AddNew()
                     Dim saveMethodResult = SaveRecord(False)
-                    If Not saveMethodResult.Result = MethodResult.MethodResultStatus.Successful Then
+                    If Not saveMethodResult.Result = IMethodResult.MethodResultStatus.Successful Then
                         Return saveMethodResult
                     End If
                 End If
@@ -543,7 +543,7 @@ Public Class PlantingStatus
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim deleteStatus = DeleteRecordsByFilterArguments(filterArgs, False, True)
-                    If Not deleteStatus.Result = MethodResult.MethodResultStatus.Successful Then
+                    If Not deleteStatus.Result = IMethodResult.MethodResultStatus.Successful Then
                         Return deleteStatus
                     End If
                 End If
@@ -551,7 +551,7 @@ Public Class PlantingStatus
         End With
 
         'Return the results
-        Return New MethodResult(MethodResult.MethodResultStatus.Successful)
+        Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
     End Function
 
     Public Overrides ReadOnly Property HasChanges As Boolean
@@ -560,7 +560,7 @@ Public Class PlantingStatus
         End Get
     End Property
 
-    Protected Overrides Function SaveRecordDbCommandCreate(ByRef myDb As Data.Database, ByVal bIsInsert As Boolean) As Data.Common.DbCommand
+    Protected Overrides Function SaveRecordDbCommandCreate(ByRef myDb As Database, ByVal bIsInsert As Boolean) As Global.System.Data.Common.DbCommand
         Dim cmdDB As System.Data.Common.DbCommand
         ' The command type follows mbIsNew while the parameters follow bIsInsert. The only
         ' caller passes mbIsNew, and the two must agree, or an UPDATE gets an output-only
@@ -823,15 +823,15 @@ Public Class PlantingStatus
         'Objective:
         '   Test that it is ok to delete this record before deletions are processed.
 
-        Dim methodResult As New MethodResult(MethodResult.MethodResultStatus.Failed)
+        Dim methodResult As New MethodResult(IMethodResult.MethodResultStatus.Failed)
 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.Service, ISystemArguments.ClientTypeIndex.Screen
                 Dim bDeleteOK = mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, methodResult.ErrorMessage, methodResult.WarningMessage, ignoreWarnings)
                 If bDeleteOK Then
-                    methodResult.Result = MethodResult.MethodResultStatus.Successful
+                    methodResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
-                    methodResult.Result = MethodResult.MethodResultStatus.Failed
+                    methodResult.Result = IMethodResult.MethodResultStatus.Failed
                 End If
                 Return methodResult
         End Select
@@ -845,14 +845,14 @@ Public Class PlantingStatus
         ' Warnings are skipped only when ignoreWarnings is set. Any error message returned
         ' above still blocks the delete.
         If ignoreWarnings Then
-            Return New MethodResult(MethodResult.MethodResultStatus.Successful)
+            Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
         End If
 
         If Len(methodResult.WarningMessage) > 0 Then
             Return methodResult
         End If
 
-        methodResult.Result = MethodResult.MethodResultStatus.Successful
+        methodResult.Result = IMethodResult.MethodResultStatus.Successful
         Return methodResult
     End Function
 
@@ -869,7 +869,7 @@ Public Class PlantingStatus
 
     Protected Overrides Function DeleteChildren(value As Object, broadCastEvents As Boolean, ignoreWarnings As Boolean) As IMethodResult
         Try
-            Return New MethodResult(MethodResult.MethodResultStatus.Successful)
+            Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
         Catch ex As Exception
             Return New MethodResult("Error deleting child records for Planting Status", ex)
         End Try
@@ -893,7 +893,7 @@ Public Class PlantingStatus
         ' record fails, and the failure is raised as ApplicationException.
         Dim obj As New PlantingStatus(mSysArgs, mDbTransaction)
         Dim rslt = obj.OpenRecord(value)
-        If Not rslt.Result = MethodResult.MethodResultStatus.Successful Then
+        If Not rslt.Result = IMethodResult.MethodResultStatus.Successful Then
             Throw New ApplicationException(rslt.ErrorMessage)
         End If
         ' Children get a bound one minute earlier than the parent's deletion. For example, a
@@ -903,7 +903,7 @@ Public Class PlantingStatus
         obj.DeletedDate = EmptyDateValue
         rslt = obj.SaveRecord()
 
-        If Not rslt.Result = MethodResult.MethodResultStatus.Successful Then
+        If Not rslt.Result = IMethodResult.MethodResultStatus.Successful Then
             Throw New ApplicationException(rslt.ErrorMessage)
         End If
 

@@ -247,7 +247,7 @@ Public Class PlantingTable
 	End Property
 
 
-    <DisplayName("Code"), RadPropertyKey("[dbo].[PlantingTable]", "PlantingTableCode"), StringLength(20), Required(ErrorMessage:="Code is required")> _
+    <ComponentModel.DisplayName("Code"), RadPropertyKey("[dbo].[PlantingTable]", "PlantingTableCode"), StringLength(20), Required(ErrorMessage:="Code is required")> _
 Public Property PlantingTableCode As String
 		Get
 			Return mDataRow(FieldNames.PlantingTableCode)
@@ -259,7 +259,7 @@ Public Property PlantingTableCode As String
 		End Set
 	End Property
 
-    <DisplayName("Supplier Module"), RadPropertyKey("[dbo].[PlantingTable]", "SupplierModuleId"), Required(ErrorMessage:="Supplier Module is required"), UIHint("DDLSupplierModules"), RadListFilterAttribute(True, 0)> _
+    <ComponentModel.DisplayName("Supplier Module"), RadPropertyKey("[dbo].[PlantingTable]", "SupplierModuleId"), Required(ErrorMessage:="Supplier Module is required"), UIHint("DDLSupplierModules"), RadListFilterAttribute(True, 0)> _
     Public Property SupplierModuleId As Integer
         Get
             Return mDataRow(FieldNames.SupplierModuleId)
@@ -299,7 +299,7 @@ Public Property PlantingTableCode As String
         End Get
     End Property
 
-	<DisplayName("Deleted Date"), RadPropertyKey("[dbo].[PlantingTable]", "DeletedDate"), DisplayFormat(DataFormatString:=("{0:dd/MM/yy}"))> _
+	<ComponentModel.DisplayName("Deleted Date"), RadPropertyKey("[dbo].[PlantingTable]", "DeletedDate"), DisplayFormat(DataFormatString:=("{0:dd/MM/yy}"))> _
 Public Property DeletedDate As Date
 		Get
 			Return mDataRow(FieldNames.DeletedDate)
@@ -314,7 +314,7 @@ Public Property DeletedDate As Date
 		End Set
 	End Property
 
-	<DisplayName("Created Date Time"), RadPropertyKey("[dbo].[PlantingTable]", "CreatedDateTime"), DisplayFormat(DataFormatString:=("{0:dd/MM/yy}"))> _
+	<ComponentModel.DisplayName("Created Date Time"), RadPropertyKey("[dbo].[PlantingTable]", "CreatedDateTime"), DisplayFormat(DataFormatString:=("{0:dd/MM/yy}"))> _
 Public ReadOnly Property CreatedDateTime As Date
 		Get
 			' A null creation date reads as Date.MinValue.
@@ -323,7 +323,7 @@ Public ReadOnly Property CreatedDateTime As Date
 		End Get
 	End Property
 
-	<DisplayName("Concur Time Stamp"), RadPropertyKey("[dbo].[PlantingTable]", "ConcurTimeStamp"), UIHint("HiddenInput")> _
+	<ComponentModel.DisplayName("Concur Time Stamp"), RadPropertyKey("[dbo].[PlantingTable]", "ConcurTimeStamp"), UIHint("HiddenInput")> _
 Public Overrides Property ConcurTimeStamp As Byte()
 		Get
 			If IsDBNull(mDataRow(FieldNames.ConcurTimeStamp)) Then Return Nothing

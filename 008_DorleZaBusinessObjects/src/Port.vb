@@ -143,7 +143,7 @@ Partial Public Class Port
     End Property
 
     <System.ComponentModel.DisplayName("Code")>
-    <RadPropertyKeyAttribute(Port.TABLE_NAME, FieldNames.PortCode)>
+    <RadPropertyKey(Port.TABLE_NAME, FieldNames.PortCode)>
     <StringLength(50)> _
     <Required(ErrorMessage:="Code is required")> _
     Public Property PortCode() As String
@@ -159,7 +159,7 @@ Partial Public Class Port
     End Property
 
     <System.ComponentModel.DisplayName("Description")>
-    <RadPropertyKeyAttribute(Port.TABLE_NAME, FieldNames.PortDescription)>
+    <RadPropertyKey(Port.TABLE_NAME, FieldNames.PortDescription)>
     <StringLength(50)> _
     <Required(ErrorMessage:="Description is required")> _
     Public Property PortDescription() As String
@@ -172,7 +172,7 @@ Partial Public Class Port
     End Property
 
     <System.ComponentModel.DisplayName("Deleted Date")>
-    <RadPropertyKeyAttribute(Port.TABLE_NAME, FieldNames.DeletedDate)>
+    <RadPropertyKey(Port.TABLE_NAME, FieldNames.DeletedDate)>
     <DisplayFormat(DataFormatString:="{0:dd/MM/yy}")> _
     Public Property DeletedDate() As DateTime
         Get
@@ -190,7 +190,7 @@ Partial Public Class Port
     End Property
 
     <System.ComponentModel.DisplayName("Created Date Time")>
-    <RadPropertyKeyAttribute(Port.TABLE_NAME, FieldNames.CreatedDateTime)>
+    <RadPropertyKey(Port.TABLE_NAME, FieldNames.CreatedDateTime)>
     <DisplayFormat(DataFormatString:="{0:dd/MM/yy}")> _
     Public ReadOnly Property CreatedDateTime() As DateTime
         Get
@@ -202,7 +202,7 @@ Partial Public Class Port
     End Property
 
     <System.ComponentModel.DisplayName("Concur Time Stamp")>
-    <RadPropertyKeyAttribute(Port.TABLE_NAME, FieldNames.ConcurTimeStamp)>
+    <RadPropertyKey(Port.TABLE_NAME, FieldNames.ConcurTimeStamp)>
     <UIHint("HiddenInput")> _
     Public Overrides Property ConcurTimeStamp() As Byte()
         Get
@@ -215,7 +215,7 @@ Partial Public Class Port
     End Property
 
     <System.ComponentModel.DisplayName("Default Facility")>
-    <RadPropertyKeyAttribute(Port.TABLE_NAME, FieldNames.DefaultFacilityId)>
+    <RadPropertyKey(Port.TABLE_NAME, FieldNames.DefaultFacilityId)>
     <Required(ErrorMessage:="Default Facility is required")> _
     <UIHint("DDLFacilitys")> _
     Public Property DefaultFacilityId() As Integer
@@ -260,7 +260,7 @@ Partial Public Class Port
 
     End Property
     <System.ComponentModel.DisplayName("Region")>
-    <RadPropertyKeyAttribute(Port.TABLE_NAME, FieldNames.RegionId)>
+    <RadPropertyKey(Port.TABLE_NAME, FieldNames.RegionId)>
     <Required(ErrorMessage:="Region is required")> _
     <UIHint("DDLRegions")> _
     <RadListFilterAttribute(True, 0)> _
@@ -304,7 +304,7 @@ Partial Public Class Port
 
     End Property
     <System.ComponentModel.DisplayName("Arrival Weeks")>
-    <RadPropertyKeyAttribute(Port.TABLE_NAME, FieldNames.ArrivalWeeks)>
+    <RadPropertyKey(Port.TABLE_NAME, FieldNames.ArrivalWeeks)>
     Public Property ArrivalWeeks() As Integer
         Get
             Return CType(mDataRow(FieldNames.ArrivalWeeks), Integer)
@@ -315,7 +315,7 @@ Partial Public Class Port
     End Property
 
     <System.ComponentModel.DisplayName("External Code")>
-    <RadPropertyKeyAttribute(Port.TABLE_NAME, FieldNames.ExternalPortCode)>
+    <RadPropertyKey(Port.TABLE_NAME, FieldNames.ExternalPortCode)>
     <StringLength(50)> _
     Public Property ExternalPortCode() As String
         Get
@@ -327,7 +327,7 @@ Partial Public Class Port
     End Property
 
     <System.ComponentModel.DisplayName("Market")>
-    <RadPropertyKeyAttribute(Port.TABLE_NAME, FieldNames.MarketId)>
+    <RadPropertyKey(Port.TABLE_NAME, FieldNames.MarketId)>
     <UIHint("DDLMarkets")> _
     <RadListFilterAttribute(True, 0)> _
     Public Property MarketId() As Integer
@@ -1429,13 +1429,13 @@ Partial Public Class Port
     Public Sub New()
         MyBase.New()
     End Sub
-    Public Overloads Sub New(ByVal sysArgs As Torvovia.Interfaces.ISystemArguments)
+    Public Sub New(ByVal sysArgs As Torvovia.Interfaces.ISystemArguments)
         MyBase.New(sysArgs)
     End Sub
     Public Sub New(ByVal transaction As System.Data.Common.DbTransaction)
         MyBase.New(transaction)
     End Sub
-    Public Overloads Sub New(ByVal sysArgs As Torvovia.Interfaces.ISystemArguments, ByVal transaction As System.Data.Common.DbTransaction)
+    Public Sub New(ByVal sysArgs As Torvovia.Interfaces.ISystemArguments, ByVal transaction As System.Data.Common.DbTransaction)
         MyBase.New(sysArgs, transaction)
     End Sub
     ''' <summary>

@@ -1,6 +1,6 @@
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 Public Class PrimaryDespatchValidator
 
 #Region "Invoice"

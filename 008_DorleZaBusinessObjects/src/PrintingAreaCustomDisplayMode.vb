@@ -333,7 +333,7 @@ Public Class PrintingAreaCustomDisplayMode
     ''' </summary>
     Public Overrides Function OpenRecord(ByVal value As Object) As IMethodResult
         If CInt(value) = 0 Then
-            Return (New MethodResult(MethodResult.MethodResultStatus.InvalidParams, "Unable to open record where Id has not been specified."))
+            Return (New MethodResult(IMethodResult.MethodResultStatus.InvalidParams, "Unable to open record where Id has not been specified."))
         Else
             Dim filterArgs As New FilterArguments
             With filterArgs
@@ -389,9 +389,9 @@ Public Class PrintingAreaCustomDisplayMode
                     If broadCastEvents Then
                         Me.Broadcast(objectEventType, Me.ID)
                     End If
-                    r.Result = MethodResult.MethodResultStatus.Succeed
+                    r.Result = IMethodResult.MethodResultStatus.Succeed
                 Else
-                    r.Result = MethodResult.MethodResultStatus.Failed
+                    r.Result = IMethodResult.MethodResultStatus.Failed
                 End If
                 Return (r)
             Case Else
@@ -411,7 +411,7 @@ Public Class PrintingAreaCustomDisplayMode
                 ' With no changes, nothing is sent to the database, and the stored
                 ' ConcurTimeStamp is not refreshed.
                 If Not Me.HasChanges Then
-                    Return (New MethodResult(MethodResult.MethodResultStatus.Succeed))
+                    Return (New MethodResult(IMethodResult.MethodResultStatus.Succeed))
                 Else
 
                     Try
@@ -421,7 +421,7 @@ Public Class PrintingAreaCustomDisplayMode
                         ' caller to reload before trying again.
                         If Torvovia.Core.Data.ExecuteNonQuery(mSysArgs, mDbTransaction, dbCommand) = 0 Then
                             Me.ReOpenRequired = True
-                            Return (New MethodResult(MethodResult.MethodResultStatus.Modified))
+                            Return (New MethodResult(IMethodResult.MethodResultStatus.Modified))
                         End If
 
                         If mbIsNew Then
@@ -451,7 +451,7 @@ Public Class PrintingAreaCustomDisplayMode
                         Me.OldId = Me.ID
                         mbIsNew = False
 
-                        methodResult.Result = MethodResult.MethodResultStatus.Succeed
+                        methodResult.Result = IMethodResult.MethodResultStatus.Succeed
                     Catch ex As Exception
                         ' Any exception leaves mbIsNew, OldId and the row's pending changes as
                         ' they were, so the same object can be saved again.
@@ -474,9 +474,9 @@ Public Class PrintingAreaCustomDisplayMode
 
                 Dim r As New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, r.ErrorMessage) Then
-                    r.Result = MethodResult.MethodResultStatus.Succeed
+                    r.Result = IMethodResult.MethodResultStatus.Succeed
                 Else
-                    r.Result = MethodResult.MethodResultStatus.Failed
+                    r.Result = IMethodResult.MethodResultStatus.Failed
                 End If
                 Return (r)
 
@@ -491,7 +491,7 @@ Public Class PrintingAreaCustomDisplayMode
                         If (RecordExists(args) = False) Then
                             AddNew()
                             Dim r As IMethodResult = SaveRecord(False)
-                            If (r.Result <> MethodResult.MethodResultStatus.Succeed) Then
+                            If (r.Result <> IMethodResult.MethodResultStatus.Succeed) Then
                                 Return (r)
                             End If
                         End If
@@ -502,7 +502,7 @@ Public Class PrintingAreaCustomDisplayMode
                         If RecordExists(args) = True Then
                             MyBase.EnforceDelete = True
                             Dim r As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)
-                            If (r.Result <> MethodResult.MethodResultStatus.Succeed) Then
+                            If (r.Result <> IMethodResult.MethodResultStatus.Succeed) Then
                                 Return (r)
                             End If
                         End If
@@ -642,7 +642,7 @@ Public Class PrintingAreaCustomDisplayMode
     Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As IMethodResult
         ' Equals only matches a boxed Integer 0. A Long 0 or the string "0" goes on to
         ' OpenRecord.
-        If value.Equals(0) Then Return New MethodResult(MethodResult.MethodResultStatus.InvalidParams, "Unable to delete " + ClassNameAsWords + " & record where PrintingAreaCustomDisplayModeId has not been specified.")
+        If value.Equals(0) Then Return New MethodResult(IMethodResult.MethodResultStatus.InvalidParams, "Unable to delete " + ClassNameAsWords + " & record where PrintingAreaCustomDisplayModeId has not been specified.")
 
         Dim r As IMethodResult
         Select Case mSysArgs.ClientType
@@ -653,9 +653,9 @@ Public Class PrintingAreaCustomDisplayMode
                     If broadCastEvents Then
                         Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, Me.ID)
                     End If
-                    r.Result = MethodResult.MethodResultStatus.Succeed
+                    r.Result = IMethodResult.MethodResultStatus.Succeed
                 Else
-                    r.Result = MethodResult.MethodResultStatus.Failed
+                    r.Result = IMethodResult.MethodResultStatus.Failed
                 End If
                 Return (r)
 
@@ -668,22 +668,22 @@ Public Class PrintingAreaCustomDisplayMode
                     ' than it counts as already deleted, and without EnforceDelete the call
                     ' returns Succeed with nothing changed.
                     If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (Not Me.EnforceDelete) Then
-                        Return New MethodResult(MethodResult.MethodResultStatus.Succeed) ' already deleted and not enforced
+                        Return New MethodResult(IMethodResult.MethodResultStatus.Succeed) ' already deleted and not enforced
                     End If
-                    If (r.Result <> MethodResult.MethodResultStatus.Succeed) Then
+                    If (r.Result <> IMethodResult.MethodResultStatus.Succeed) Then
                         Return (r)
                     End If
 
                     ' Passing True makes DeleteRecordOK ignore warnings. Only errors stop the
                     ' delete here.
                     r = Me.DeleteRecordOK(value, True) 'last minute check
-                    If (r.Result <> MethodResult.MethodResultStatus.Succeed) Then
+                    If (r.Result <> IMethodResult.MethodResultStatus.Succeed) Then
                         Return (r)
                     End If
 
                     ' Mapping rows are processed before this row's own delete command runs.
                     r = Me.DeleteChildren(CInt(value), broadCastEvents, ignoreWarnings)
-                    If (r.Result <> MethodResult.MethodResultStatus.Succeed) Then
+                    If (r.Result <> IMethodResult.MethodResultStatus.Succeed) Then
                         Return (r)
                     End If
 
@@ -707,7 +707,7 @@ Public Class PrintingAreaCustomDisplayMode
                         Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     End If
 
-                    Return New MethodResult(MethodResult.MethodResultStatus.Succeed)
+                    Return New MethodResult(IMethodResult.MethodResultStatus.Succeed)
 
                 Catch ex As Exception
                     ' A SqlException with this ErrorCode is turned into the application's
@@ -725,15 +725,15 @@ Public Class PrintingAreaCustomDisplayMode
 
     Public Overrides Function DeleteRecordOK(ByVal value As Object, ByVal ignoreWarnings As Boolean) As IMethodResult
 
-        Dim r As New MethodResult(MethodResult.MethodResultStatus.InvalidParams)
+        Dim r As New MethodResult(IMethodResult.MethodResultStatus.InvalidParams)
 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WebService
 
                 If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, r.ErrorMessage, r.WarningMessage, ignoreWarnings) Then
-                    r.Result = MethodResult.MethodResultStatus.Succeed
+                    r.Result = IMethodResult.MethodResultStatus.Succeed
                 Else
-                    r.Result = MethodResult.MethodResultStatus.InvalidParams
+                    r.Result = IMethodResult.MethodResultStatus.InvalidParams
                 End If
 
             Case Else
@@ -745,13 +745,13 @@ Public Class PrintingAreaCustomDisplayMode
                     Return (r)
                 End If
                 If ignoreWarnings Then
-                    Return (New MethodResult(MethodResult.MethodResultStatus.Succeed))
+                    Return (New MethodResult(IMethodResult.MethodResultStatus.Succeed))
                 End If
                 If Len(r.WarningMessage) > 0 Then
                     Return (r)
                 End If
 
-                r.Result = MethodResult.MethodResultStatus.Succeed
+                r.Result = IMethodResult.MethodResultStatus.Succeed
         End Select
 
         Return r
@@ -777,11 +777,11 @@ Public Class PrintingAreaCustomDisplayMode
             ' same mode.
             printingareacustomdisplaymodemapping.EnforceDelete = MyBase.EnforceDelete
             Dim r As IMethodResult = printingareacustomdisplaymodemapping.DeleteRecordsByPrintingAreaCustomDisplayModeId(CInt(value), broadCastEvents, ignoreWarnings)
-            If (r.Result <> MethodResult.MethodResultStatus.Succeed) Then
+            If (r.Result <> IMethodResult.MethodResultStatus.Succeed) Then
                 Return (r)
             End If
 
-            Return (New MethodResult(MethodResult.MethodResultStatus.Succeed))
+            Return (New MethodResult(IMethodResult.MethodResultStatus.Succeed))
 
         Catch ex As Exception
             ' Failures are returned as a result, not thrown, so DeleteRecord stops before
@@ -807,7 +807,7 @@ Public Class PrintingAreaCustomDisplayMode
 
         Dim obj As New PrintingAreaCustomDisplayMode(mSysArgs, mDbTransaction)
         Dim r As IMethodResult = obj.OpenRecord(value)
-        If (r.Result <> MethodResult.MethodResultStatus.Succeed) Then
+        If (r.Result <> IMethodResult.MethodResultStatus.Succeed) Then
             Throw New ApplicationException(r.ErrorMessage)
         End If
         ' Capture this before DeletedDate is cleared, because after the save it holds the
@@ -816,7 +816,7 @@ Public Class PrintingAreaCustomDisplayMode
         ' Clearing DeletedDate through the property also sets RecordIsDeleted to False.
         obj.DeletedDate = Constants.EmptyDateValue
         r = obj.SaveRecord()
-        If (r.Result <> MethodResult.MethodResultStatus.Succeed) Then
+        If (r.Result <> IMethodResult.MethodResultStatus.Succeed) Then
             Throw New ApplicationException(r.ErrorMessage)
         End If
 

@@ -313,7 +313,7 @@ Public Class PrintingAreaTileSize
 
   ''' <summary>PrintingAreaTileSizeCode</summary>
   <DisplayNameAttribute("Code"),
-  RadPropertyKeyAttribute("[dbo].[PrintingAreaTileSize]", "PrintingAreaTileSizeCode"),
+  RadPropertyKey("[dbo].[PrintingAreaTileSize]", "PrintingAreaTileSizeCode"),
   DataType(DataType.MultilineText),
   Required(ErrorMessage:="Code is required")>
   Public Property PrintingAreaTileSizeCode() As String
@@ -329,7 +329,7 @@ Public Class PrintingAreaTileSize
 
   ''' <summary>PrintingAreaTileSizeDescription</summary>
   <DisplayNameAttribute("Description"),
-  RadPropertyKeyAttribute("[dbo].[PrintingAreaTileSize]", "PrintingAreaTileSizeDescription"),
+  RadPropertyKey("[dbo].[PrintingAreaTileSize]", "PrintingAreaTileSizeDescription"),
   DataType(DataType.MultilineText),
   Required(ErrorMessage:="Description is required")>
   Public Property PrintingAreaTileSizeDescription() As String
@@ -343,7 +343,7 @@ Public Class PrintingAreaTileSize
 
   ''' <summary>DeletedDate</summary>
   <DisplayNameAttribute("Deleted Date"),
-  RadPropertyKeyAttribute("[dbo].[PrintingAreaTileSize]", "DeletedDate"),
+  RadPropertyKey("[dbo].[PrintingAreaTileSize]", "DeletedDate"),
   DisplayFormat(DataFormatString:="{0:dd/MM/yy}")>
   Public Property DeletedDate() As DateTime
     Get
@@ -361,7 +361,7 @@ Public Class PrintingAreaTileSize
 
   ''' <summary>CreatedDateTime</summary>
   <DisplayNameAttribute("Created Date Time"),
-  RadPropertyKeyAttribute("[dbo].[PrintingAreaTileSize]", "CreatedDateTime"),
+  RadPropertyKey("[dbo].[PrintingAreaTileSize]", "CreatedDateTime"),
   DisplayFormat(DataFormatString:="{0:dd/MM/yy}")>
   Public ReadOnly Property CreatedDateTime() As DateTime
     Get
@@ -375,7 +375,7 @@ Public Class PrintingAreaTileSize
 
   ''' <summary>ConcurTimeStamp</summary>
   <DisplayNameAttribute("Concur Time Stamp"),
-  RadPropertyKeyAttribute("[dbo].[PrintingAreaTileSize]", "ConcurTimeStamp"),
+  RadPropertyKey("[dbo].[PrintingAreaTileSize]", "ConcurTimeStamp"),
   UIHint("HiddenInput")>
   Public Overrides Property ConcurTimeStamp() As Byte()
     Get
@@ -499,7 +499,7 @@ Public Class PrintingAreaTileSize
     If CInt(value) = 0 Then
       ' Create a method result object indicating that we have 
       ' caused an error since an Id of zero has been passed.
-      OpenRecord = New MethodResult(MethodResult.MethodResultStatus.Exception, "Unable to open record where Id has not been specified.")
+      OpenRecord = New MethodResult(IMethodResult.MethodResultStatus.Exception, "Unable to open record where Id has not been specified.")
 
     Else
 
@@ -626,7 +626,7 @@ Public Class PrintingAreaTileSize
     ' If data has not been modified (DataRow.RowState = DataRowState.Unchanged)
     ' and the object is not new, then there is no point persisting the object.
     ' Just return a successful MethodResult object.
-    If Not HasChanges Then Return New MethodResult(MethodResult.MethodResultStatus.Successful)
+    If Not HasChanges Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
     ' Validation runs before the HasChanges test, so an unchanged record with a duplicate code
     ' or a stale timestamp still fails rather than reporting success.
@@ -638,7 +638,7 @@ Public Class PrintingAreaTileSize
 
       ' Create database command to perform the save operation which
       ' persists data to the database.
-      Dim myDbCommand As Data.Common.DbCommand = SaveRecordDbCommandCreate(mDb, bIsInsert)
+      Dim myDbCommand As Global.System.Data.Common.DbCommand = SaveRecordDbCommandCreate(mDb, bIsInsert)
 
       ' Execute the save procedure to affect the database update.
       If Data.ExecuteNonQuery(mSysArgs, mDbTransaction, myDbCommand) = 0 Then
@@ -646,7 +646,7 @@ Public Class PrintingAreaTileSize
         ' the record was changed or removed since it was opened. ReOpenRequired tells the caller
         ' to reload before trying again.
         ReOpenRequired = True
-        Return New MethodResult(MethodResult.MethodResultStatus.FailNotFound)
+        Return New MethodResult(IMethodResult.MethodResultStatus.FailNotFound)
       Else
 
         ' Set the object ID from newly inserted record.
@@ -680,7 +680,7 @@ Public Class PrintingAreaTileSize
         ' an insert, and a failed update still targets the Id it was opened with.
         mbIsNew = False
 
-        mr.Result = MethodResult.MethodResultStatus.Successful
+        mr.Result = IMethodResult.MethodResultStatus.Successful
 
       End If
 
@@ -730,7 +730,7 @@ Public Class PrintingAreaTileSize
           AddNew()
 
           mr = SaveRecord(False)
-          If mr.Result <> MethodResult.MethodResultStatus.Successful Then
+          If mr.Result <> IMethodResult.MethodResultStatus.Successful Then
             Return mr
           End If
         End If
@@ -742,14 +742,14 @@ Public Class PrintingAreaTileSize
         If RecordExists(args) Then
           Me.EnforceDelete = True
           mr = DeleteRecordsByFilterArguments(args, False, True)
-          If mr.Result <> MethodResult.MethodResultStatus.Successful Then
+          If mr.Result <> IMethodResult.MethodResultStatus.Successful Then
             Return mr
           End If
         End If
       Next
     End With
 
-    Return New MethodResult(MethodResult.MethodResultStatus.Successful)
+    Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
 
   End Function
@@ -837,7 +837,7 @@ Public Class PrintingAreaTileSize
 
     ' Retrieve an sql command object for our update query.
     '
-    Dim myCommand As Data.Common.DbCommand = myDb.GetSqlStringCommand(sql.ToString)
+    Dim myCommand As Global.System.Data.Common.DbCommand = myDb.GetSqlStringCommand(sql.ToString)
 
     ' Our where clause uses the OldIdValue.
     ' 
@@ -854,12 +854,12 @@ Public Class PrintingAreaTileSize
     myDb.AddInParameter(myDbCommand, FieldNames.PrintingAreaTileSizeDescription, DbType.String, PrintingAreaTileSizeDescription)
     myDb.AddInParameter(myDbCommand, FieldNames.DeletedDate, DbType.DateTime, DeletedDate)
 
-    Dim concurrencyParm As Data.SqlClient.SqlParameter
+    Dim concurrencyParm As Global.System.Data.SqlClient.SqlParameter
     ' The cast requires the command to be a SqlCommand; any other provider's command throws
     ' InvalidCastException here. On insert there is no timestamp yet, so the parameter is output
     ' only. On update it carries the value the record was opened with into the WHERE clause and
     ' returns the new one.
-    concurrencyParm = CType(myDbCommand, Data.SqlClient.SqlCommand).Parameters.Add("@ConcurTimeStamp", SqlDbType.Binary, 14)
+    concurrencyParm = CType(myDbCommand, Global.System.Data.SqlClient.SqlCommand).Parameters.Add("@ConcurTimeStamp", SqlDbType.Binary, 14)
     If bIsInsert Then
       concurrencyParm.Direction = ParameterDirection.Output
     Else
@@ -961,7 +961,7 @@ Public Class PrintingAreaTileSize
   Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEvents As Boolean, ignoreWarnings As Boolean) As IMethodResult
 
     If value.Equals(0) Then
-      Return New MethodResult(MethodResult.MethodResultStatus.Exception, "Unable to delete " + ClassNameAsWords + " & record where " + FieldNames.PrintingAreaTileSizeId + " has not been specified.")
+      Return New MethodResult(IMethodResult.MethodResultStatus.Exception, "Unable to delete " + ClassNameAsWords + " & record where " + FieldNames.PrintingAreaTileSizeId + " has not been specified.")
     End If
 
     Select Case mSysArgs.ClientType
@@ -993,24 +993,24 @@ Public Class PrintingAreaTileSize
       If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
 
         ' Soft delete, i.e record already presenting as deleted and EnforceDelete = False, or client.  Exit nicely.
-        Return New MethodResult(MethodResult.MethodResultStatus.Successful)
+        Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
       End If
 
-      If dbResult.Result = MethodResult.MethodResultStatus.Successful Then
+      If dbResult.Result = IMethodResult.MethodResultStatus.Successful Then
 
         ' Warnings are ignored here (True), so only errors from DeleteRecordOK stop the delete.
         dbResult = DeleteRecordOK(value, True)
 
-        If dbResult.Result = MethodResult.MethodResultStatus.Successful Then
+        If dbResult.Result = IMethodResult.MethodResultStatus.Successful Then
 
           dbResult = DeleteChildren(CInt(value), broadCastEvents, ignoreWarnings)
 
-          If dbResult.Result = MethodResult.MethodResultStatus.Successful Then
+          If dbResult.Result = IMethodResult.MethodResultStatus.Successful Then
 
             ' Declare a Do nothing command which will be configured during
             'the creation process.
-            Dim myDbCommand As Data.Common.DbCommand = Nothing
+            Dim myDbCommand As Global.System.Data.Common.DbCommand = Nothing
 
             Dim args As New FilterArguments
             With args
@@ -1034,7 +1034,7 @@ Public Class PrintingAreaTileSize
               Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
             End If
 
-            dbResult = New MethodResult(MethodResult.MethodResultStatus.Successful)
+            dbResult = New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
           End If
 
@@ -1045,8 +1045,8 @@ Public Class PrintingAreaTileSize
       ' A SqlException with this ErrorCode gets its message built by
       ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the generic message
       ' below.
-      If TypeOf ex Is Data.SqlClient.SqlException Then
-        If DirectCast(ex, Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+      If TypeOf ex Is Global.System.Data.SqlClient.SqlException Then
+        If DirectCast(ex, Global.System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
           Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
         End If
       End If
@@ -1062,7 +1062,7 @@ Public Class PrintingAreaTileSize
   ''' </summary>
   Public Overrides Function DeleteRecordOK(ByVal value As Object, ByVal ignoreWarnings As Boolean) As IMethodResult
 
-    Dim methodResult As New MethodResult(MethodResult.MethodResultStatus.Exception)
+    Dim methodResult As New MethodResult(IMethodResult.MethodResultStatus.Exception)
     Select Case mSysArgs.ClientType
       Case ISystemArguments.ClientTypeIndex.ServerStandAlone, ISystemArguments.ClientTypeIndex.ServerArchitecture
         If Not mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, methodResult.ErrorMessage, methodResult.WarningMessage, ignoreWarnings) Then
@@ -1080,7 +1080,7 @@ Public Class PrintingAreaTileSize
 
     ' Is a dependant record. 
     If ignoreWarnings Then
-      Return New MethodResult(MethodResult.MethodResultStatus.Successful)
+      Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
     End If
 
     ' Has warnings?
@@ -1089,7 +1089,7 @@ Public Class PrintingAreaTileSize
     End If
 
     ' No errors or warnings.
-    methodResult.Result = MethodResult.MethodResultStatus.Successful
+    methodResult.Result = IMethodResult.MethodResultStatus.Successful
 
     Return methodResult
 
@@ -1124,7 +1124,7 @@ Public Class PrintingAreaTileSize
 
       ' If there are child records to delete, then perform the required processing here.
 
-      Return New MethodResult(MethodResult.MethodResultStatus.Successful)
+      Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
     Catch ex As Exception
 
@@ -1155,7 +1155,7 @@ Public Class PrintingAreaTileSize
     Dim mr As IMethodResult = PrintingAreaWorkingTileSize.OpenRecord(value)
     ' Unlike most methods here, failures throw InvalidOperationException instead of returning a
     ' MethodResult.
-    If mr.Result <> MethodResult.MethodResultStatus.Successful Then
+    If mr.Result <> IMethodResult.MethodResultStatus.Successful Then
       Throw New InvalidOperationException(mr.ErrorMessage)
     End If
 
@@ -1164,7 +1164,7 @@ Public Class PrintingAreaTileSize
     Dim originalDeletedDate As DateTime = PrintingAreaWorkingTileSize.DeletedDate.AddMinutes(-1)
     PrintingAreaWorkingTileSize.DeletedDate = EmptyDateValue
     mr = PrintingAreaWorkingTileSize.SaveRecord()
-    If mr.Result <> MethodResult.MethodResultStatus.Successful Then
+    If mr.Result <> IMethodResult.MethodResultStatus.Successful Then
       Throw New InvalidOperationException(mr.ErrorMessage)
     End If
     ReActivateChildRecords(value, originalDeletedDate)

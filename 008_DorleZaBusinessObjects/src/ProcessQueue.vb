@@ -18,7 +18,6 @@ Imports System.Runtime.Serialization
 
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IObjectEvents
 
 
 <DataContract()> Public Class ProcessQueue
@@ -759,7 +758,7 @@ Imports Torvovia.Interfaces.IObjectEvents
 
     End Function
 
-    Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, ByVal parentObjectTypeName As String, ByVal parentId As Object, ByVal checkedValues() As Object, ByVal unCheckedValues() As Object, ByVal optionalArgument As Object) As IMethodResult
+    Public Overrides Function SaveCheckedListData(ByVal datObject As Torvovia.Interfaces.IDataObject, ByVal parentObjectTypeName As String, ByVal parentId As Object, ByVal checkedValues() As Object, ByVal unCheckedValues() As Object, ByVal optionalArgument As Object) As IMethodResult
 
         Dim result As IMethodResult
 

@@ -573,14 +573,6 @@ Partial Public Class Product
                 SetFilter(Product.TABLE_NAME, "ShowSize", DbType.Boolean, value, arithOperator)
             End Set
         End Property
-        Public Property ShowGrade(Optional arithOperator As String = "=") As Boolean
-            Get
-                Return GetFilterValue(Product.TABLE_NAME, "ShowGrade", False)
-            End Get
-            Set(value As Boolean)
-                SetFilter(Product.TABLE_NAME, "ShowGrade", DbType.Boolean, value, arithOperator)
-            End Set
-        End Property
 
 #End Region
 

@@ -20,14 +20,14 @@ Partial Public Class Product
         Dim lCount As Integer
 
         ' The result starts as FatalError, so any path that does not set it explicitly reports
-        ' failure. The Windows branch overwrites it from the provider's answer. The counting
+        ' failure. The WCF branch overwrites it from the provider's answer. The counting
         ' branch sets Successful only when nothing blocks.
         lMethodResult = New MethodResult(IMethodResult.MethodResultStatus.FatalError)
-        ' The client type selects who performs the check: the data provider for Windows and
+        ' The client type selects who performs the check: the data provider for WCF and
         ' WinForms, or the record counts below for every other type.
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.WinForms
-                ' For Windows and WinForms clients the data provider's Boolean answer alone sets
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.WinForms
+                ' For WCF and WinForms clients the data provider's Boolean answer alone sets
                 ' the status. None of the per-type counts in Case Else run. The provider is handed
                 ' this object, the id, both message strings of the result and ignoreWarnings.
                 If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, lMethodResult.ErrorMessage, lMethodResult.WarningMessage, ignoreWarnings) Then
@@ -36,11 +36,11 @@ Partial Public Class Product
                     lMethodResult.Result = IMethodResult.MethodResultStatus.FatalError
                 End If
 
-            ' Every client type other than Windows and WinForms is checked here by counting
+            ' Every client type other than WCF and WinForms is checked here by counting
             ' references record type by record type. Each check runs even after an earlier one has
             ' found references. The caller therefore gets one line per blocking record type in a
             ' single message, not just the first. A check added to this list does not run for
-            ' Windows or WinForms clients, which take the provider branch above instead.
+            ' WCF or WinForms clients, which take the provider branch above instead.
             Case Else
                 ' The product label is read once and reused as the subject of every error line
                 ' below.
@@ -399,7 +399,7 @@ Partial Public Class Product
                 Return lMethodResult
 
             End Select
-        ' Only the Windows and WinForms branch reaches this line, because every path through Case
+        ' Only the WCF and WinForms branch reaches this line, because every path through Case
         ' Else returns earlier.
         Return lMethodResult
     End Function

@@ -303,10 +303,6 @@ Partial Public Class Product
 
 #End Region
 
-    Public Property IncludeNoOrdersAllowedOnFetchList As Boolean
-
-    Public Property GenerationRequiredOnFetchList As Boolean
-
 #Region "Generated Properties"
 
     ''' <summary>

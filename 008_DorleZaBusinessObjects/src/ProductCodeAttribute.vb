@@ -242,7 +242,7 @@ Public Class ProductCodeAttribute
     Public Overrides Function OpenRecord(value As Object) As IMethodResult
         ' CInt(Nothing) is 0, so a missing value is refused here as well as an explicit 0.
         If CInt(value) = 0 Then
-            Return New MethodResult(MethodResult.MethodResultStatus.Failed, "Unable to open record where Id has not been specified.")
+            Return New MethodResult(IMethodResult.MethodResultStatus.Failed, "Unable to open record where Id has not been specified.")
         End If
         Dim filterArgs As ProductCodeAttribute.FilterArguments = New FilterArguments
         With filterArgs
@@ -298,9 +298,9 @@ Public Class ProductCodeAttribute
                     If broadCastEvents Then
                         Broadcast(sAction, Me.ID)
                     End If
-                    rvo.Result = MethodResult.MethodResultStatus.Success
+                    rvo.Result = IMethodResult.MethodResultStatus.Success
                 Else
-                    rvo.Result = MethodResult.MethodResultStatus.ClientServerComms
+                    rvo.Result = IMethodResult.MethodResultStatus.ClientServerComms
                 End If
                 Return rvo
         End Select
@@ -316,7 +316,7 @@ Public Class ProductCodeAttribute
         ' another description is still rejected. An unchanged, valid record returns Success
         ' with no database write, audit or broadcast.
         If Not Me.HasChanges Then
-            Return New MethodResult(MethodResult.MethodResultStatus.Success)
+            Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         End If
         Try
             Dim cmd As System.Data.Common.DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
@@ -324,7 +324,7 @@ Public Class ProductCodeAttribute
             ' ReOpenRequired tells the caller to reload before trying again.
             If Torvovia.Core.Data.ExecuteNonQuery(mSysArgs, mDbTransaction, cmd) = 0 Then
                 ReOpenRequired = True
-                Return New MethodResult(MethodResult.MethodResultStatus.Deleted)
+                Return New MethodResult(IMethodResult.MethodResultStatus.Deleted)
             Else
                 If mbIsNew Then
                     ' Only an insert takes its id from ReturnId. An update keeps the id it
@@ -362,9 +362,9 @@ Public Class ProductCodeAttribute
             Case ISystemArguments.ClientTypeIndex.GenericClientHosted, ISystemArguments.ClientTypeIndex.GenericClientRemote
                 Dim rvo As New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, rvo.ErrorMessage) Then
-                    rvo.Result = MethodResult.MethodResultStatus.Success
+                    rvo.Result = IMethodResult.MethodResultStatus.Success
                 Else
-                    rvo.Result = MethodResult.MethodResultStatus.ClientServerComms
+                    rvo.Result = IMethodResult.MethodResultStatus.ClientServerComms
                 End If
                 Return rvo
         End Select
@@ -379,7 +379,7 @@ Public Class ProductCodeAttribute
                 If Not RecordExists(filterArgs) Then
                     Me.AddNew()
                     Dim result As IMethodResult = SaveRecord(False)
-                    If result.Result <> MethodResult.MethodResultStatus.Success Then Return result
+                    If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
                 End If
             Next i
             'remove unchecked values from the set
@@ -389,11 +389,11 @@ Public Class ProductCodeAttribute
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
-                    If result.Result <> MethodResult.MethodResultStatus.Success Then Return result
+                    If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
                 End If
             Next i
         End With
-        Return New MethodResult(MethodResult.MethodResultStatus.Success)
+        Return New MethodResult(IMethodResult.MethodResultStatus.Success)
     End Function
 
     Public Overrides ReadOnly Property HasChanges() As Boolean
@@ -507,7 +507,7 @@ Public Class ProductCodeAttribute
         ' Only a boxed Integer 0 equals 0 here. A Long 0 or the string "0" goes on to
         ' OpenRecord, and Nothing throws before this test.
         If value.Equals(0) Then
-            Return New MethodResult(MethodResult.MethodResultStatus.Failed, "Unable to delete " & ClassNameAsWords & " & record where ProductCodeAttributeId has not been specified.")
+            Return New MethodResult(IMethodResult.MethodResultStatus.Failed, "Unable to delete " & ClassNameAsWords & " & record where ProductCodeAttributeId has not been specified.")
         End If
         Dim rvo As Torvovia.Interfaces.IMethodResult
         Select Case mSysArgs.ClientType
@@ -519,9 +519,9 @@ Public Class ProductCodeAttribute
                     If broadCastEvents Then
                         Broadcast(IObjectEvents.zalbeRexAction.rsDelete, Me.ID)
                     End If
-                    rvo.Result = MethodResult.MethodResultStatus.Success
+                    rvo.Result = IMethodResult.MethodResultStatus.Success
                 Else
-                    rvo.Result = MethodResult.MethodResultStatus.ClientServerComms
+                    rvo.Result = IMethodResult.MethodResultStatus.ClientServerComms
                 End If
                 Return rvo
         End Select
@@ -532,17 +532,17 @@ Public Class ProductCodeAttribute
             ' set. Server time is used rather than local time, so client clock drift does not
             ' affect this.
             If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (EnforceDelete = False) Then
-                Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
-            If rvo.Result <> MethodResult.MethodResultStatus.Success Then
+            If rvo.Result <> IMethodResult.MethodResultStatus.Success Then
                 Return rvo
             End If
             ' DeleteRecordOK is called with ignoreWarnings True, so only errors stop the
             ' delete at this step.
             rvo = DeleteRecordOK(value, True)
-            If rvo.Result <> MethodResult.MethodResultStatus.Success Then Return rvo
+            If rvo.Result <> IMethodResult.MethodResultStatus.Success Then Return rvo
             rvo = DeleteChildren(CInt(value), broadCastEvents, ignoreWarnings)
-            If rvo.Result <> MethodResult.MethodResultStatus.Success Then Return rvo
+            If rvo.Result <> IMethodResult.MethodResultStatus.Success Then Return rvo
             Dim filterArgs As ProductCodeAttribute.FilterArguments = New FilterArguments
             'this field is unique in the database so use filter to select record to delete.
             filterArgs.ClearFilterParameters()
@@ -553,7 +553,7 @@ Public Class ProductCodeAttribute
             RecordIsDeleted = True
             DeleteRecordAudit()
             If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.rsDelete, value)
-            Return New MethodResult(MethodResult.MethodResultStatus.Success)
+            Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
             If TypeOf (ex) Is System.Data.SqlClient.SqlException Then
                 If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
@@ -566,15 +566,15 @@ Public Class ProductCodeAttribute
     End Function
 
     Public Overrides Function DeleteRecordOK(ByVal value As Object, ignoreWarnings As Boolean) As Torvovia.Interfaces.IMethodResult
-        Dim rvo As New MethodResult(MethodResult.MethodResultStatus.Failed)
+        Dim rvo As New MethodResult(IMethodResult.MethodResultStatus.Failed)
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.GenericClientHosted, ISystemArguments.ClientTypeIndex.GenericClientRemote
                 ' Remote clients get both error and warning text back from the provider in the
                 ' same result.
                 If mSysArgs.DalvaVanProvider.DeleteRecordOK(CType(Me, IDataObject), value, rvo.ErrorMessage, rvo.WarningMessage, ignoreWarnings) Then
-                    rvo.Result = MethodResult.MethodResultStatus.Success
+                    rvo.Result = IMethodResult.MethodResultStatus.Success
                 Else
-                    rvo.Result = MethodResult.MethodResultStatus.Failed
+                    rvo.Result = IMethodResult.MethodResultStatus.Failed
                 End If
                 Return rvo
         End Select
@@ -583,9 +583,9 @@ Public Class ProductCodeAttribute
         ' Errors block even when warnings are ignored. Warnings block only when ignoreWarnings
         ' is False. With no messages set, the result becomes Success.
         If Len(rvo.ErrorMessage) > 0 Then Return rvo
-        If CBool(ignoreWarnings) Then Return New MethodResult(MethodResult.MethodResultStatus.Success)
+        If CBool(ignoreWarnings) Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         If Len(rvo.WarningMessage) > 0 Then Return rvo
-        rvo.Result = MethodResult.MethodResultStatus.Success
+        rvo.Result = IMethodResult.MethodResultStatus.Success
         Return rvo
     End Function
 
@@ -604,7 +604,7 @@ Public Class ProductCodeAttribute
 
     Protected Overrides Function DeleteChildren(ByVal value As Object, ByVal broadCastEvents As Boolean, ignoreWarnings As Boolean) As Torvovia.Interfaces.IMethodResult
         Try
-            Return New MethodResult(MethodResult.MethodResultStatus.Success)
+            Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
             Return New MethodResult("Error deleting child records for Product Code Attribute", ex)
         End Try
@@ -622,7 +622,7 @@ Public Class ProductCodeAttribute
         ' reactivation.
         Dim obj As New ProductCodeAttribute(mSysArgs, mDbTransaction)
         Dim result As Torvovia.Interfaces.IMethodResult = obj.OpenRecord(value)
-        If result.Result <> MethodResult.MethodResultStatus.Success Then
+        If result.Result <> IMethodResult.MethodResultStatus.Success Then
             Throw New ApplicationException(result.ErrorMessage)
         End If
         ' The date must be captured before the next line clears it. A record deleted at 14:05
@@ -632,7 +632,7 @@ Public Class ProductCodeAttribute
         ' This save runs the duplicate check. If an active record already has the same
         ' description, the reactivation fails with an ApplicationException.
         result = obj.SaveRecord()
-        If result.Result <> MethodResult.MethodResultStatus.Success Then
+        If result.Result <> IMethodResult.MethodResultStatus.Success Then
             Throw New ApplicationException(result.ErrorMessage)
         End If
         'notify all child records also need re-activating.

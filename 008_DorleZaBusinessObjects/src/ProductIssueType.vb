@@ -340,7 +340,7 @@ Imports System.Runtime.Serialization
         If CInt(value) = 0 Then
             ' CInt turns Nothing into 0, so a missing id also ends here. CInt on DBNull throws
             ' instead of returning Fail.
-            Return New MethodResult(MethodResult.MethodResultStatus.Fail, "Unable to open record where Id has not been specified.")
+            Return New MethodResult(IMethodResult.MethodResultStatus.Fail, "Unable to open record where Id has not been specified.")
         End If
 
         Dim filterArgs As New ProductIssueType.FilterArguments
@@ -524,10 +524,10 @@ Imports System.Runtime.Serialization
         ' Remote clients pass the whole checked/unchecked change to the provider in one call.
         If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, methodResult.ErrorMessage) Then
           ' Successful - data validated and saved
-          methodResult.Result = MethodResult.MethodResultStatus.Pass
+          methodResult.Result = IMethodResult.MethodResultStatus.Pass
         Else
           ' No save
-          methodResult.Result = MethodResult.MethodResultStatus.SaveRecordFailed
+          methodResult.Result = IMethodResult.MethodResultStatus.SaveRecordFailed
         End If
         Return methodResult
 
@@ -550,7 +550,7 @@ Imports System.Runtime.Serialization
               Dim myMethodResult As IMethodResult = SaveRecord(False)
               ' The first failure returns at once. Rows already added or removed earlier in either
               ' loop stay as they are.
-              If myMethodResult.Result <> MethodResult.MethodResultStatus.Pass Then Return myMethodResult
+              If myMethodResult.Result <> IMethodResult.MethodResultStatus.Pass Then Return myMethodResult
 
             End If
           Next i
@@ -562,13 +562,13 @@ Imports System.Runtime.Serialization
               ' Remove record
               Me.EnforceDelete = True ' Added, to allow removal from linker
               Dim myMethodResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
-              If myMethodResult.Result <> MethodResult.MethodResultStatus.Pass Then Return myMethodResult
+              If myMethodResult.Result <> IMethodResult.MethodResultStatus.Pass Then Return myMethodResult
             End If
           Next i
 
         End With
 
-        Return New MethodResult(MethodResult.MethodResultStatus.Pass)
+        Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
 
     End Select
 
@@ -862,7 +862,7 @@ Imports System.Runtime.Serialization
     ' Returns True with a warning message if it is suggested that the user check something before deleting, and they are given the option to delete or not delete a record
     ' Returns False with an error message if the record cannot be deleted
 
-    Dim methodResult As New MethodResult(MethodResult.MethodResultStatus.Fail) ' Deny deletion by default
+    Dim methodResult As New MethodResult(IMethodResult.MethodResultStatus.Fail) ' Deny deletion by default
 
     Select Case mSysArgs.ClientType
 
@@ -871,10 +871,10 @@ Imports System.Runtime.Serialization
 
         If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, methodResult.ErrorMessage, methodResult.WarningMessage, ignoreWarnings) Then
           ' Record can be deleted with no warning or error so return OK (true) and no message
-          methodResult.Result = MethodResult.MethodResultStatus.Pass
+          methodResult.Result = IMethodResult.MethodResultStatus.Pass
 
         Else
-          methodResult.Result = MethodResult.MethodResultStatus.Fail
+          methodResult.Result = IMethodResult.MethodResultStatus.Fail
 
         End If
 
@@ -887,13 +887,13 @@ Imports System.Runtime.Serialization
         If Len(methodResult.ErrorMessage) > 0 Then Return methodResult
 
         ' Warning Tests
-        If ignoreWarnings Then Return New MethodResult(MethodResult.MethodResultStatus.Pass)
+        If ignoreWarnings Then Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
         If Len(methodResult.WarningMessage) > 0 Then Return methodResult
 
         ' No rules are defined here, so the direct path always ends in Pass. Error messages would
         ' take precedence over ignoreWarnings. DeleteRecord calls this with ignoreWarnings True,
         ' so warnings never stop a direct delete.
-        methodResult.Result = MethodResult.MethodResultStatus.Pass
+        methodResult.Result = IMethodResult.MethodResultStatus.Pass
 
     End Select
 
@@ -919,7 +919,7 @@ Imports System.Runtime.Serialization
     Try
       ' Add child delete code here
 
-      Return New MethodResult(MethodResult.MethodResultStatus.Pass)
+      Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
 
     Catch ex As Exception
       Return New MethodResult("Error deleting child records for " & ClassNameToText, ex)

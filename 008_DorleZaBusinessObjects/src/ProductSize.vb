@@ -429,7 +429,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
     ''' The Required attribute cannot catch the DataTable default of -1, because the value is an
     ''' Integer and never empty.
     ''' </summary>
-    <DisplayName("Produce")> <RadPropertyKeyAttribute("[dbo].[ProductSize]", "ProduceId")> <System.ComponentModel.DataAnnotations.Required(ErrorMessage:="Produce is required")> <System.ComponentModel.DataAnnotations.UIHint("DDLProduces")> <RadListFilterAttribute(True, 0)> Public Property ProduceId() As Integer
+    <DisplayName("Produce")> <RadPropertyKey("[dbo].[ProductSize]", "ProduceId")> <System.ComponentModel.DataAnnotations.Required(ErrorMessage:="Produce is required")> <System.ComponentModel.DataAnnotations.UIHint("DDLProduces")> <RadListFilterAttribute(True, 0)> Public Property ProduceId() As Integer
         Get
             Return mDataRow("ProduceId")
         End Get
@@ -485,7 +485,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
 #Region " ProductSizeCode "
 
-    <DisplayName("Code")> <RadPropertyKeyAttribute("[dbo].[ProductSize]", "ProductSizeCode")>
+    <DisplayName("Code")> <RadPropertyKey("[dbo].[ProductSize]", "ProductSizeCode")>
     <System.ComponentModel.DataAnnotations.StringLength(10)>
     <System.ComponentModel.DataAnnotations.Required(ErrorMessage:="Code is required")> Public Property ProductSizeCode() As String
         Get
@@ -503,7 +503,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
 #Region " ProductSizeDescription "
 
-    <DisplayName("Description")> <RadPropertyKeyAttribute("[dbo].[ProductSize]", "ProductSizeDescription")>
+    <DisplayName("Description")> <RadPropertyKey("[dbo].[ProductSize]", "ProductSizeDescription")>
     <System.ComponentModel.DataAnnotations.StringLength(50)>
     <System.ComponentModel.DataAnnotations.Required(ErrorMessage:="Description is required")> Public Property DescriptionField() As String
         Get
@@ -521,7 +521,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
 #Region " DeletedDate "
 
-    <DisplayName("Deleted Date")> <RadPropertyKeyAttribute("[dbo].[ProductSize]", "DeletedDate")> <DisplayFormat(DataFormatString:="{0:dd/MM/yy}")> Public Property DeletedDate() As DateTime
+    <DisplayName("Deleted Date")> <RadPropertyKey("[dbo].[ProductSize]", "DeletedDate")> <DisplayFormat(DataFormatString:="{0:dd/MM/yy}")> Public Property DeletedDate() As DateTime
         Get
             Return mDataRow("DeletedDate")
         End Get
@@ -538,7 +538,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
 #Region " CreatedDateTime "
 
-    <DisplayName("Created Date Time")> <RadPropertyKeyAttribute("[dbo].[ProductSize]", "CreatedDateTime")> <DisplayFormat(DataFormatString:="{0:dd/MM/yy}")>
+    <DisplayName("Created Date Time")> <RadPropertyKey("[dbo].[ProductSize]", "CreatedDateTime")> <DisplayFormat(DataFormatString:="{0:dd/MM/yy}")>
     Public ReadOnly Property CreatedDateTime() As DateTime
         Get
             If IsDBNull(mDataRow("CreatedDateTime")) Then
@@ -557,7 +557,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
     ''' A Nothing timestamp is allowed so a concurrency override can be applied. The UPDATE then
     ''' compares against a NULL parameter.
     ''' </summary>
-    <DisplayName("Concur Time Stamp")> <RadPropertyKeyAttribute("[dbo].[ProductSize]", "ConcurTimeStamp")>
+    <DisplayName("Concur Time Stamp")> <RadPropertyKey("[dbo].[ProductSize]", "ConcurTimeStamp")>
     <System.ComponentModel.DataAnnotations.UIHint("HiddenInput")>
     Public Overrides Property ConcurTimeStamp() As Byte()
         Get
@@ -578,7 +578,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
 #Region " MmCount "
 
-    <DisplayName("MMCount")> <RadPropertyKeyAttribute("[dbo].[ProductSize]", "MMCount")>
+    <DisplayName("MMCount")> <RadPropertyKey("[dbo].[ProductSize]", "MMCount")>
     <System.ComponentModel.DataAnnotations.StringLength(50)>
     <System.ComponentModel.DataAnnotations.Required(ErrorMessage:="MMCount is required")> Public Property MmCount() As String
         Get
@@ -595,7 +595,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
 #Region " MmCountMin "
 
-    <DisplayName("MMCount Min")> <RadPropertyKeyAttribute("[dbo].[ProductSize]", "MMCountMin")>
+    <DisplayName("MMCount Min")> <RadPropertyKey("[dbo].[ProductSize]", "MMCountMin")>
     <System.ComponentModel.DataAnnotations.Required(ErrorMessage:="MMCount Min is required")> Public Property MmCountMin() As Integer
         Get
             Return mDataRow("MMCountMin")
@@ -611,7 +611,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
 #Region " MmCountMax "
 
-    <DisplayName("MMCount Max")> <RadPropertyKeyAttribute("[dbo].[ProductSize]", "MMCountMax")>
+    <DisplayName("MMCount Max")> <RadPropertyKey("[dbo].[ProductSize]", "MMCountMax")>
     <System.ComponentModel.DataAnnotations.Required(ErrorMessage:="MMCount Max is required")> Public Property MmCountMax() As Integer
         Get
             Return mDataRow("MMCountMax")
@@ -627,7 +627,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
 #Region " IncludeInTonnesPerHectareCalculation "
 
-    <DisplayName("Include In Tonnes Per Hecatre Calculation")> <RadPropertyKeyAttribute("[dbo].[ProductSize]", "IncludeInTonnesPerHectareCalculation")>
+    <DisplayName("Include In Tonnes Per Hecatre Calculation")> <RadPropertyKey("[dbo].[ProductSize]", "IncludeInTonnesPerHectareCalculation")>
     <System.ComponentModel.DataAnnotations.UIHint("CheckBox")>
     Public Property IncludeInTonnesPerHectareCalculation() As Boolean
         Get
@@ -644,7 +644,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
 #Region " SortOrder "
 
-    <DisplayName("Sort Order")> <RadPropertyKeyAttribute("[dbo].[ProductSize]", "SortOrder")>
+    <DisplayName("Sort Order")> <RadPropertyKey("[dbo].[ProductSize]", "SortOrder")>
     <System.ComponentModel.DataAnnotations.Required(ErrorMessage:="Sort Order is required")> Public Property SortOrder() As Integer
         Get
             Return mDataRow("SortOrder")

@@ -615,7 +615,7 @@ Partial Public Class ProductToCustomer
 
         ' Quick check
         If CInt(value) = 0 Then
-            Return New MethodResult(MethodResult.MethodResultStatus.Failed, "Unable to open record where Id has not been specified.")
+            Return New MethodResult(IMethodResult.MethodResultStatus.Failed, "Unable to open record where Id has not been specified.")
         End If
 
         ' Opens by Id with the default DeletedDate filter cleared, so soft-deleted rows open
@@ -667,9 +667,9 @@ Partial Public Class ProductToCustomer
                     If broadCastEvents Then
                         Me.Broadcast(SaveAction, Me.ID)
                     End If
-                    .Result = MethodResult.MethodResultStatus.Success
+                    .Result = IMethodResult.MethodResultStatus.Success
                 Else
-                    .Result = MethodResult.MethodResultStatus.[Error]
+                    .Result = IMethodResult.MethodResultStatus.[Error]
                 End If
             End With
             Return result
@@ -708,7 +708,7 @@ Partial Public Class ProductToCustomer
                     ' returns Updated with ReOpenRequired set, and leaves the row, Id and
                     ' timestamp untouched.
                     ReOpenRequired = True
-                    Return New MethodResult(MethodResult.MethodResultStatus.Updated)
+                    Return New MethodResult(IMethodResult.MethodResultStatus.Updated)
                 End If
 
                 ' Set new Id from DB.
@@ -747,7 +747,7 @@ Partial Public Class ProductToCustomer
                 mbIsNew = False
 
                 ' Return Success.
-                IsSaveOK.Result = MethodResult.MethodResultStatus.Success
+                IsSaveOK.Result = IMethodResult.MethodResultStatus.Success
 
             Catch ex As Exception
                 ' Any exception, including one from the audit or broadcast steps, becomes an
@@ -782,9 +782,9 @@ Partial Public Class ProductToCustomer
             Dim result As New MethodResult
             With result
                 If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, .ErrorMessage) Then
-                    .Result = MethodResult.MethodResultStatus.Success
+                    .Result = IMethodResult.MethodResultStatus.Success
                 Else
-                    .Result = MethodResult.MethodResultStatus.[Error]
+                    .Result = IMethodResult.MethodResultStatus.[Error]
                 End If
             End With
             Return result
@@ -1023,7 +1023,7 @@ Partial Public Class ProductToCustomer
         If value.Equals(0) Then
             ' Equals matches only a boxed Integer 0. A Long or String zero is not caught here;
             ' it goes on to OpenRecord, whose CInt check rejects it.
-            Return New MethodResult(MethodResult.MethodResultStatus.Failed, "Unable to delete " & Me.ClassNameAsWords & " record where ProductToCustomerId has not been specified.")
+            Return New MethodResult(IMethodResult.MethodResultStatus.Failed, "Unable to delete " & Me.ClassNameAsWords & " record where ProductToCustomerId has not been specified.")
         End If
 
         Dim deleteResult As IMethodResult
@@ -1036,9 +1036,9 @@ Partial Public Class ProductToCustomer
                     If broadCastEvents Then
                         Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
                     End If
-                    .Result = MethodResult.MethodResultStatus.Success
+                    .Result = IMethodResult.MethodResultStatus.Success
                 Else
-                    .Result = MethodResult.MethodResultStatus.[Error]
+                    .Result = IMethodResult.MethodResultStatus.[Error]
                 End If
             End With
             Return deleteResult
@@ -1051,20 +1051,20 @@ Partial Public Class ProductToCustomer
             deleteResult = OpenRecord(value)
             If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                 ' Always delete a record which has already been marked as deleted.
-                Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
-            If deleteResult.Result <> MethodResult.MethodResultStatus.Success Then Return deleteResult
+            If deleteResult.Result <> IMethodResult.MethodResultStatus.Success Then Return deleteResult
 
             ' A call to DeleteRecordOK ensures that we don't break database integirty, it can also allow the configured class to live
             ' additional code to determine wether a record is okay to delete or not.
             deleteResult = DeleteRecordOK(value, True)
-            If deleteResult.Result <> MethodResult.MethodResultStatus.Success Then Return deleteResult
+            If deleteResult.Result <> IMethodResult.MethodResultStatus.Success Then Return deleteResult
 
             ' Delete Child records and then the parent record in one big transaction. If something goes wrong with the children then
             ' abort the delete of the parent.
             deleteResult = DeleteChildren(CInt(value), broadCastEvents, ignoreWarnings)
 
-            If deleteResult.Result <> MethodResult.MethodResultStatus.Success Then Return deleteResult
+            If deleteResult.Result <> IMethodResult.MethodResultStatus.Success Then Return deleteResult
 
             ' Delete
             Dim filterArgs As New FilterArguments
@@ -1082,7 +1082,7 @@ Partial Public Class ProductToCustomer
             If broadCastEvents Then
                 Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
             End If
-            Return New MethodResult(MethodResult.MethodResultStatus.Success)
+            Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
 
@@ -1110,17 +1110,17 @@ Partial Public Class ProductToCustomer
 
     ' Delete Record.
     Public Overrides Function DeleteRecordOK(ByVal value As Object, ByVal ignoreWarnings As Boolean) As IMethodResult
-        Dim deleteResult As New MethodResult(MethodResult.MethodResultStatus.Failed)
+        Dim deleteResult As New MethodResult(IMethodResult.MethodResultStatus.Failed)
 
         If mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.Web OrElse
             mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.WebApi Then
             With deleteResult
                 If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, .ErrorMessage, .WarningMessage, ignoreWarnings) Then
                     ' OK.
-                    deleteResult.Result = MethodResult.MethodResultStatus.Success
+                    deleteResult.Result = IMethodResult.MethodResultStatus.Success
 
                 Else
-                    deleteResult.Result = MethodResult.MethodResultStatus.Failed
+                    deleteResult.Result = IMethodResult.MethodResultStatus.Failed
                 End If
             End With
             Return deleteResult
@@ -1131,14 +1131,14 @@ Partial Public Class ProductToCustomer
         If Len(deleteResult.ErrorMessage) > 0 Then
             Return deleteResult
         ElseIf ignoreWarnings Then
-            Return New MethodResult(MethodResult.MethodResultStatus.Success)
+            Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Else
             If Len(deleteResult.WarningMessage) > 0 Then
                 Return deleteResult
             End If
         End If
 
-        deleteResult.Result = MethodResult.MethodResultStatus.Success
+        deleteResult.Result = IMethodResult.MethodResultStatus.Success
 
         DeleteRecordOK = deleteResult
 
@@ -1167,7 +1167,7 @@ Partial Public Class ProductToCustomer
 
             ' No work required !
 
-            Return New MethodResult(MethodResult.MethodResultStatus.Success)
+            Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
             Return New MethodResult("Error deleting child records for Product To Customer", ex)

@@ -761,7 +761,7 @@ Public Class ProductToOrderProduct
 	''' <param name="fieldName">This parameter identifies the specific field that is to be validated.  It matches the [ColumnName] in the table.</param>
 	''' <returns>ValidateRecordResults contains the status and any associated message.</returns>
 	''' <remarks></remarks>
-	Public Overrides Function ValidateField(ByVal fieldName As String) As IValidateRecordResult
+	Public Function ValidateField(ByVal fieldName As String) As IValidateRecordResult
 		' Check the field to see if it is valid
 
 		Select Case fieldName

@@ -998,7 +998,7 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
         If RecordExists(filterArgs) Then
           EnforceDelete = True
           Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
-          If result.Result <> IMethodResult.MethodResultStatus.RecordDeleted Then
+          If result.Result <> IMethodResult.MethodResultStatus.Success Then
             Return result
           End If
         End If

@@ -1068,7 +1068,7 @@ Public Class ProductionPlanTemplateToGrader
     ''' Each row becomes its own instance sharing this transaction. The result is an in-memory
     ''' array, so LINQ applied to the IQueryable runs in memory, not in SQL.
     ''' </summary>
-    Public Function ProductionPlanTemplateToGraders() As IQueryable(Of ProductionPlanTemplateToGrader)
+    Public Overloads Function ProductionPlanTemplateToGraders() As IQueryable(Of ProductionPlanTemplateToGrader)
 
         Return ProductionPlanTemplateToGraders(New ProductionPlanTemplateToGrader.FilterArguments)
 
@@ -1277,7 +1277,7 @@ Public Class ProductionPlanTemplateToGrader
     End Function
 
 
-    Public Function ListAsProductionPlanTemplateToGraders() As List(Of ProductionPlanTemplateToGrader)
+    Public Overloads Function ListAsProductionPlanTemplateToGraders() As List(Of ProductionPlanTemplateToGrader)
 
         ' Passes no filter arguments at all, whereas ProductionPlanTemplateToGraders() passes a
         ' new FilterArguments carrying its default DeletedDate parameter.

@@ -799,7 +799,7 @@ Public Class ProductionPlanToOrderLine
                 End Select
         End Select
     End Function
-    Public Function ListAsProductionPlanToOrderLines() As List(Of ProductionPlanToOrderLine)
+    Public Overloads Function ListAsProductionPlanToOrderLines() As List(Of ProductionPlanToOrderLine)
         ' This passes Nothing, not a new FilterArguments, so no default DeletedDate parameter is
         ' built here. ProductionPlanToOrderLines() does build one.
         Return Me.ListAsProductionPlanToOrderLines(Nothing)

@@ -388,7 +388,7 @@ Public Class ProgrammeGroup
     Public Overrides Function OpenRecord(value As [Object]) As IMethodResult
         ' Id 0 fails without a query. Non-numeric values throw from CType before the check.
         If CType(value, Int32) = 0 Then
-            Return New MethodResult(MethodResult.MethodResultStatus.Failed, "Unable to open record where Id has not been specified.")
+            Return New MethodResult(IMethodResult.MethodResultStatus.Failed, "Unable to open record where Id has not been specified.")
         Else
             Dim filterArgs As New FilterArguments
             With filterArgs
@@ -449,9 +449,9 @@ Public Class ProgrammeGroup
                     If broadCastEvents Then
                         Me.Broadcast(saveType, ID)
                     End If
-                    result.Result = MethodResult.MethodResultStatus.Successful
+                    result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
-                    result.Result = MethodResult.MethodResultStatus.Unsuccessful
+                    result.Result = IMethodResult.MethodResultStatus.Unsuccessful
                 End If
                 Return result
         End Select
@@ -467,7 +467,7 @@ Public Class ProgrammeGroup
 
         ' With nothing changed, no command is sent, and OldId, mbIsNew and the stamp stay as they
         ' were.
-        If Not HasChanges Then Return New MethodResult(MethodResult.MethodResultStatus.Successful)
+        If Not HasChanges Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
 
         Try
@@ -478,7 +478,7 @@ Public Class ProgrammeGroup
             If nRowsAffected = 0 Then
                 'Record is deleted or contains an invalid ConcurrentTimeStamp -> unable to save!
                 ReOpenRequired = True
-                Return New MethodResult(MethodResult.MethodResultStatus.RecordChanged)
+                Return New MethodResult(IMethodResult.MethodResultStatus.RecordChanged)
             Else
 
                 If Me.mbIsNew Then
@@ -512,7 +512,7 @@ Public Class ProgrammeGroup
             Me.mbIsNew = False
 
 
-            mrResult.Result = MethodResult.MethodResultStatus.Successful
+            mrResult.Result = IMethodResult.MethodResultStatus.Successful
 
         Catch ex As Exception
             ' An exception leaves mbIsNew and OldId unchanged, so a retry repeats the same insert
@@ -529,9 +529,9 @@ Public Class ProgrammeGroup
             Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Proxy
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, result.ErrorMessage) Then
-                    result.Result = MethodResult.MethodResultStatus.Successful
+                    result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
-                    result.Result = MethodResult.MethodResultStatus.Unsuccessful
+                    result.Result = IMethodResult.MethodResultStatus.Unsuccessful
                 End If
                 Return result
         End Select
@@ -545,7 +545,7 @@ Public Class ProgrammeGroup
                 If Not RecordExists(filterArgs) Then
                     AddNew()
                     Dim saveResult As IMethodResult = SaveRecord(False)
-                    If saveResult.Result <> MethodResult.MethodResultStatus.Successful Then
+                    If saveResult.Result <> IMethodResult.MethodResultStatus.Successful Then
                         Return saveResult
                     End If
                 End If
@@ -557,7 +557,7 @@ Public Class ProgrammeGroup
                 If Me.RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
-                    If deleteResult.Result <> MethodResult.MethodResultStatus.Successful Then
+                    If deleteResult.Result <> IMethodResult.MethodResultStatus.Successful Then
                         Return deleteResult
                     End If
                 End If
@@ -565,7 +565,7 @@ Public Class ProgrammeGroup
         End With
 
         'Finished
-        Return New MethodResult(MethodResult.MethodResultStatus.Successful)
+        Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
     End Function
 
@@ -719,7 +719,7 @@ Public Class ProgrammeGroup
         ' DO NOT modify the method signature or it will break things..
 
         If value.Equals(0) Then
-            Return New MethodResult(MethodResult.MethodResultStatus.Failed, "Unable to delete " & ClassNameAsWords & " & record where ProgrammeGroupId has not been specified.")
+            Return New MethodResult(IMethodResult.MethodResultStatus.Failed, "Unable to delete " & ClassNameAsWords & " & record where ProgrammeGroupId has not been specified.")
         End If
 
         Dim outcome As IMethodResult
@@ -731,9 +731,9 @@ Public Class ProgrammeGroup
                     If broadCastEvents Then
                         Me.Broadcast(IObjectEvents.zalbeRexAction.delete, ID)
                     End If
-                    outcome.Result = MethodResult.MethodResultStatus.Successful
+                    outcome.Result = IMethodResult.MethodResultStatus.Successful
                 Else
-                    outcome.Result = MethodResult.MethodResultStatus.Unsuccessful
+                    outcome.Result = IMethodResult.MethodResultStatus.Unsuccessful
                 End If
                 Return outcome
         End Select
@@ -746,19 +746,19 @@ Public Class ProgrammeGroup
             ' EnforceDelete is set, success is returned without sending a command.
             If DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Me.EnforceDelete = False Then
                 'This record is already deleted!
-                Return New MethodResult(MethodResult.MethodResultStatus.Successful)
+                Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If
-            If outcome.Result <> MethodResult.MethodResultStatus.Successful Then Return outcome
+            If outcome.Result <> IMethodResult.MethodResultStatus.Successful Then Return outcome
 
             ' Does the Delete pass business rules?
             outcome = Me.DeleteRecordOK(value, True)
-            If outcome.Result <> MethodResult.MethodResultStatus.Successful Then Return outcome
+            If outcome.Result <> IMethodResult.MethodResultStatus.Successful Then Return outcome
 
             ' Delete any child records.
             ' Note: This functionality would be more elegantly replaced with
             ' cascading delete in the database.
             outcome = Me.DeleteChildren(CInt(value), broadCastEvents, ignoreWarnings)
-            If outcome.Result <> MethodResult.MethodResultStatus.Successful Then Return outcome
+            If outcome.Result <> IMethodResult.MethodResultStatus.Successful Then Return outcome
 
             Dim deleteFilterArgs As New FilterArguments
             With deleteFilterArgs
@@ -778,7 +778,7 @@ Public Class ProgrammeGroup
                 Me.Broadcast(IObjectEvents.zalbeRexAction.delete, value)
             End If
 
-            Return New MethodResult(MethodResult.MethodResultStatus.Successful)
+            Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
         Catch ex As Exception
             ' This SqlException ErrorCode is turned into the foreign-key constraint message. Other
@@ -801,14 +801,14 @@ Public Class ProgrammeGroup
     ''' </summary>
     Public Overrides Function DeleteRecordOK(value As [Object], ignoreWarnings As Boolean) As IMethodResult
 
-        Dim result As New MethodResult(MethodResult.MethodResultStatus.Failed)
+        Dim result As New MethodResult(IMethodResult.MethodResultStatus.Failed)
 
         Select Case Me.mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Proxy
                 If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, result.ErrorMessage, result.WarningMessage, ignoreWarnings) Then
-                    result.Result = MethodResult.MethodResultStatus.Successful
+                    result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
-                    result.Result = MethodResult.MethodResultStatus.Failed
+                    result.Result = IMethodResult.MethodResultStatus.Failed
                 End If
                 Return result
         End Select
@@ -820,14 +820,14 @@ Public Class ProgrammeGroup
         End If
 
         If ignoreWarnings Then
-            Return New MethodResult(MethodResult.MethodResultStatus.Successful)
+            Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
         End If
 
         If Len(result.WarningMessage) > 0 Then
             Return result
         End If
 
-        result.Result = MethodResult.MethodResultStatus.Successful
+        result.Result = IMethodResult.MethodResultStatus.Successful
         Return result
 
     End Function
@@ -845,7 +845,7 @@ Public Class ProgrammeGroup
     Protected Overrides Function DeleteChildren(ByVal value As [Object], broadCastEvents As Boolean, ignoreWarnings As Boolean) As IMethodResult
         Try
             ' No children to delete enforced or otherwise.
-            Return New MethodResult(MethodResult.MethodResultStatus.Successful)
+            Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
         Catch ex As Exception
             Return New MethodResult("Error deleting child records for Programme Group", ex)
@@ -874,7 +874,7 @@ Public Class ProgrammeGroup
         If FieldNames.DeletedDate.Length = 0 Then Exit Sub
         Dim Record As New ProgrammeGroup(mSysArgs, mDbTransaction)
         Dim result As IMethodResult = Record.OpenRecord(value)
-        If result.Result <> MethodResult.MethodResultStatus.Successful Then Throw New InvalidOperationException(result.ErrorMessage)
+        If result.Result <> IMethodResult.MethodResultStatus.Successful Then Throw New InvalidOperationException(result.ErrorMessage)
         ' Children are reactivated from one minute before the parent's deletion. For example, a
         ' parent deleted at 10:30 passes 10:29.
         Dim DateWasDeleted As DateTime = Record.DeletedDate.AddMinutes(-1)
@@ -882,7 +882,7 @@ Public Class ProgrammeGroup
         ' The save runs the full validation. Reactivation fails if any other record, active or
         ' deleted, now holds the same code, or if the stamp has moved on.
         result = Record.SaveRecord
-        If result.Result <> MethodResult.MethodResultStatus.Successful Then Throw New InvalidOperationException(result.ErrorMessage)
+        If result.Result <> IMethodResult.MethodResultStatus.Successful Then Throw New InvalidOperationException(result.ErrorMessage)
         ReActivateChildRecords(value, DateWasDeleted)
     End Sub
 

@@ -347,7 +347,7 @@ Partial	 Public Class Promotion
         Dim lValidation As System.Collections.Generic.List(Of Torvovia.Interfaces.IValidateRecordResult)
 
         Select Case mSysArgs.ClientType
-            Case Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_Client, Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_ReportServer
+            Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_Client, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_ReportServer
                 Dim oCSMethodResult As Torvovia.Core.MethodResult = New Torvovia.Core.MethodResult
 
                 ' Remote clients hand the whole save to DalvaVanProvider. This branch runs no local
@@ -355,9 +355,9 @@ Partial	 Public Class Promotion
                 ' provider reports success.
                 If mSysArgs.DalvaVanProvider.SaveRecordData(Me, oCSMethodResult.ErrorMessage) = True Then
                     If broadCastEvents = True Then Broadcast(eAction, ID)
-                    oCSMethodResult.Result = Interfaces.IMethodResult.MethodResultStatus.Success
+                    oCSMethodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
-                    oCSMethodResult.Result = Interfaces.IMethodResult.MethodResultStatus.Failure_Saving
+                    oCSMethodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Failure_Saving
                 End If
 
                 Return oCSMethodResult
@@ -398,7 +398,7 @@ Partial	 Public Class Promotion
                     ' before retrying.
                     If Torvovia.Core.Data.ExecuteNonQuery(mSysArgs, mDbTransaction, cmdInsert) = 0 Then
                         ReOpenRequired = True
-                        Return New Torvovia.Core.MethodResult(Interfaces.IMethodResult.MethodResultStatus.Failure_Saving_Concurrency_Exception)
+                        Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Failure_Saving_Concurrency_Exception)
                     End If
 
                     ' Set primary key on AddNew
@@ -425,7 +425,7 @@ Partial	 Public Class Promotion
                     OldId = ID
                     mbIsNew = False
 
-                    oMethodResult.Result = Interfaces.IMethodResult.MethodResultStatus.Success
+                    oMethodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
 
                 Catch ex As Exception
                     ' Any exception becomes a failed result instead of propagating. AcceptChanges
@@ -445,12 +445,12 @@ Partial	 Public Class Promotion
         Dim intIdx As Integer
 
         Select Case mSysArgs.ClientType
-            Case Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_Client, Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_ReportServer
+            Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_Client, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_ReportServer
                 Dim oMethodResult As Torvovia.Core.MethodResult = New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, oMethodResult.ErrorMessage) Then
-                    oMethodResult.Result = Interfaces.IMethodResult.MethodResultStatus.Success
+                    oMethodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
-                    oMethodResult.Result = Interfaces.IMethodResult.MethodResultStatus.Failure_Saving
+                    oMethodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Failure_Saving
                 End If
                 Return oMethodResult
             Case Else
@@ -469,7 +469,7 @@ Partial	 Public Class Promotion
                             Dim oResult As Torvovia.Interfaces.IMethodResult = SaveRecord(False)
                             ' The first failed save ends the method with that result; rows saved
                             ' in earlier passes are not undone here.
-                            If oResult.Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then
+                            If oResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
                                 Return oResult
                             End If
                         End If
@@ -482,7 +482,7 @@ Partial	 Public Class Promotion
                         If RecordExists(args) = True Then
                             Me.EnforceDelete = True
                             Dim oResult As Torvovia.Interfaces.IMethodResult = DeleteRecordsByFilterArguments(args, False, True)
-                            If oResult.Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then
+                            If oResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
                                 Return oResult
                             End If
                         End If
@@ -672,15 +672,15 @@ Partial	 Public Class Promotion
         End If
 
         Select Case mSysArgs.ClientType
-            Case Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_Client, Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_ReportServer
+            Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_Client, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_ReportServer
                 methodResult = New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
                     ' On remote clients the provider receives ignoreWarnings and EnforceDelete and
                     ' carries out the whole delete.
                     If broadCastEvents = True Then Broadcast(radDelete, ID)
-                    methodResult.Result = Interfaces.IMethodResult.MethodResultStatus.Success
+                    methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
-                    methodResult.Result = Interfaces.IMethodResult.MethodResultStatus.Failure_Saving
+                    methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Failure_Saving
                 End If
 
                 Return methodResult
@@ -697,10 +697,10 @@ Partial	 Public Class Promotion
                     ' success is returned and no delete command is issued. The comparison uses the
                     ' server clock, not the local one.
                     If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
-                        Return New Torvovia.Core.MethodResult(Interfaces.IMethodResult.MethodResultStatus.Success)
+                        Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
                     End If
 
-                    If methodResult.Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then
+                    If methodResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
                         Return methodResult
                     End If
 
@@ -708,13 +708,13 @@ Partial	 Public Class Promotion
                     ' audit and broadcast. Each step stops the method at the first failure.
                     methodResult = DeleteRecordOK(value, True)
 
-                    If methodResult.Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then
+                    If methodResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
                         Return methodResult
                     End If
 
                     methodResult = DeleteChildren(CInt(value), broadCastEvents, ignoreWarnings)
 
-                    If methodResult.Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then
+                    If methodResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
                         Return methodResult
                     End If
 
@@ -765,7 +765,7 @@ Partial	 Public Class Promotion
     Public Overrides Function DeleteRecordOK(ByVal value As Object, ByVal ignoreWarnings As Boolean) As Torvovia.Interfaces.IMethodResult
 
         Select Case mSysArgs.ClientType
-            Case Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_Client, Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_ReportServer
+            Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_Client, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_ReportServer
                 Dim methodResult As New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Failure_DeletingWarning)
                 If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, methodResult.ErrorMessage, methodResult.WarningMessage, ignoreWarnings) = True Then
                     methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
@@ -859,7 +859,7 @@ Partial	 Public Class Promotion
         result = parentRecord.OpenRecord(value)
         ' Failures throw ApplicationException with the result's message instead of returning a
         ' result, unlike the save and delete methods.
-        If result.Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException(result.ErrorMessage)
+        If result.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException(result.ErrorMessage)
 
         ' One minute earlier than the stored deletion, so child rows stamped slightly before the
         ' parent are still found by ReActivateChildRecords. For example, a parent deleted at 10:30
@@ -869,7 +869,7 @@ Partial	 Public Class Promotion
         ' SaveRecord runs the duplicate-code and concurrency checks, so reactivation can fail with
         ' their messages.
         result = parentRecord.SaveRecord()
-        If result.Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException(result.ErrorMessage)
+        If result.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException(result.ErrorMessage)
 
         'Reactivate children
         ReActivateChildRecords(value, originalDeletedDate)
@@ -919,7 +919,7 @@ Partial	 Public Class Promotion
 
     Public Overrides Function ListAsDataTable(ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As System.Data.DataTable
         Select Case mSysArgs.ClientType
-            Case Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_Client, Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_ReportServer
+            Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_Client, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_ReportServer
                 Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
             Case Else
                 Dim sList As String
@@ -1035,7 +1035,7 @@ Partial	 Public Class Promotion
     Public Overrides Function FetchDataSet(ByVal fetchName As String, ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As System.Data.DataSet
 
         Select Case mSysArgs.ClientType
-            Case Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_Client, Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_ReportServer
+            Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_Client, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_ReportServer
                 Return (mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs))
             Case Else
                 Select Case fetchName
@@ -1054,7 +1054,7 @@ Partial	 Public Class Promotion
     Public Overrides Function PerformGenericOperation(ByVal methodName As String, ByVal szData As String, ByRef errmsg As String) As Boolean
 
         Select Case mSysArgs.ClientType
-            Case Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_Client, Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_ReportServer
+            Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_Client, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_ReportServer
                 Return (mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg))
             Case Else
                 Select Case methodName
@@ -1072,7 +1072,7 @@ Partial	 Public Class Promotion
     Public Overrides Function PerformGenericOperation(ByVal fetchName As String, ByVal dsData As DataSet, ByRef errMsg As String) As Boolean
 
         Select Case mSysArgs.ClientType
-            Case Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_Client, Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_ReportServer
+            Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_Client, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.Remote_Web_ReportServer
                 Return (mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg))
             Case Else
                 Select Case fetchName

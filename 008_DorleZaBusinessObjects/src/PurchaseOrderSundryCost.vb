@@ -100,7 +100,7 @@ Public Class PurchaseOrderSundryCost
     Const LIST_SQL_ORDER_BY As String = " ORDER BY PurchaseOrderId"
 #End Region
 
-    Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments Implements IBusinessObjectClass.CreateInstanceOfFilterArguments
+    Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
         Return New PurchaseOrderSundryCost.FilterArguments
     End Function
     Public Overrides ReadOnly Property GenericUIEnabled As Boolean
@@ -1773,13 +1773,13 @@ Public Class PurchaseOrderSundryCost
     ''' The OpenRecord result is not checked, so callers get the instance whether or not the
     ''' open succeeded.
     ''' </summary>
-    Public Function GetBusinessObject(objectId As Integer) As Core.BaseBusinessClass Implements IBusinessObjectClass.GetBusinessObject
+    Public Function GetBusinessObject(objectId As Integer) As Core.BaseBusinessClass Implements ICharacteristicParent.GetBusinessObject
         Dim businessObject As New PurchaseOrderSundryCost(mSysArgs, mDbTransaction)
         businessObject.OpenRecord(objectId)
         Return businessObject
     End Function
 
-    Public ReadOnly Property IdFieldName As String Implements IBusinessObjectClass.IdFieldName
+    Public ReadOnly Property IdFieldName As String Implements ICharacteristicParent.IdFieldName
         Get
             Return "PurchaseOrderSundryCostId"
         End Get
@@ -1800,7 +1800,7 @@ Public Class PurchaseOrderSundryCost
         Return (New OperationalCostCharacteristic(mSysArgs, mDbTransaction)).ListAsOperationalCostCharacteristicsWithProperties(filterArgs, {"CharacteristicValue", "CharacteristicTypeId", "FromDate", "ToDate"})
     End Function
 
-    Public Function ListAsDataTableById(objectId As Integer) As DataTable Implements IBusinessObjectClass.ListAsDataTableById
+    Public Function ListAsDataTableById(objectId As Integer) As DataTable Implements ICharacteristicParent.ListAsDataTableById
         Dim filterArgs As New PurchaseOrderSundryCost.FilterArguments
         ' A zero or negative id lists every record through Id <> -1, still subject to the
         ' constructor's DeletedDate parameter.

@@ -8,7 +8,6 @@ Imports Torvovia.Core
 Imports Torvovia.Core.Data
 Imports Torvovia.Interfaces
 Imports System.Runtime.Serialization
-Imports Torvovia.Interfaces.IFilterArguments
 Imports System.ComponentModel
 Imports System.ComponentModel.DataAnnotations
 Imports System.Text
@@ -1168,7 +1167,7 @@ Public Class PurchaseOrderSundryCostProduct
         MyBase.New(transaction)
     End Sub
 
-    Public Overloads Sub New(sysArgs As ISystemArguments, transaction As DbTransaction)
+    Public Sub New(sysArgs As ISystemArguments, transaction As DbTransaction)
         MyBase.New(sysArgs, transaction)
     End Sub
     'NewCommon() prepares the Meta tables ready for a new object.

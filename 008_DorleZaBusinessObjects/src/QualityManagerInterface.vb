@@ -47,7 +47,7 @@ Public Class QualityManagerInterface
             End If
 
             Dim sa = New Core.SystemArguments()
-            sa.ClientType = ISystemArguments.ClientTypeIndex.WinClient
+            sa.ClientType = ISystemArguments.ClientTypeIndex.Windows
             sa.ObjectEvents = New Core.ObjectEvents()
             sa.Db = New Microsoft.Practices.EnterpriseLibrary.Data.Sql.SqlDatabase(cmConnectionString)
             sa.ErrorLoggingIsEnabled = True
@@ -165,7 +165,7 @@ Public Class QualityManagerInterface
         Return sampleTypeDataSet.Tables(0)
     End Function
 
-    Public Function GetRejectAnalysis(ByVal packrun As String, ByVal sampleTypeDescription As String) As DataTable
+    Public Function GetRejectAnalysis(ByVal packrun As String, ByVal sampleTypeDescription As String) As DataTable Implements IQualityManagerInterface.GetRejectAnalysis
         Dim getRejectAnalysisSql As String = "SELECT dbo.Defect.DefectDescription, SUM(dbo.SampleItem.Quantity) AS Quantity, dbo.SampleType.SampleTypeDescription, dbo.Sample.PackrunCode, " & _
           "SUM(dbo.Sample.SampleSize) AS SampleSize, dbo.Season.SeasonCode " & _
           "FROM dbo.Sample " & _
@@ -197,7 +197,7 @@ Public Class QualityManagerInterface
         Return rejectAnalysisDataSet.Tables(0)
     End Function
 
-    Public Function GetRejectAnalysisByTimeForPackrun(ByVal packrun As String, ByVal sampleTypeDescription As String) As DataTable
+    Public Function GetRejectAnalysisByTimeForPackrun(ByVal packrun As String, ByVal sampleTypeDescription As String) As DataTable Implements IQualityManagerInterface.GetRejectAnalysisByTimeForPackrun
         Dim getRejectAnalysisSql As String = "SELECT dbo.Defect.DefectDescription, SUM(dbo.SampleItem.Quantity) AS Quantity, dbo.SampleType.SampleTypeDescription, dbo.Sample.PackrunCode, " &
           "SUM(dbo.Sample.SampleSize) AS SampleSize, dbo.Season.SeasonCode, " &
           " Format(DATEADD(mi, DATEDIFF(mi, 0, Sample.SampleDateTime), 0),'HH:mm','en-us') AS SampleDateTime " &
@@ -226,7 +226,7 @@ Public Class QualityManagerInterface
         Return rejectAnalysisDataSet.Tables(0)
     End Function
 
-    Public Function GetSampleTestsForPackrun(ByVal packrun As String, ByVal sampleTestTypeDescription As String) As DataTable
+    Public Function GetSampleTestsForPackrun(ByVal packrun As String, ByVal sampleTestTypeDescription As String) As DataTable Implements IQualityManagerInterface.GetSampleTestsForPackrun
         Dim sql As String = "SELECT SampleTest.PackrunCode, SampleTestMethod.SampleTestMethodDescription, SampleTest.SampleNumber, SampleTestItem.ItemValue, " & _
                             "SampleTestType.SampleTestTypeDescription, SampleTest.Notes, SampleTestItem.FruitIndex, SampleTestMethod.SampleTestMethodId " & _
                             "FROM SampleTest INNER JOIN SampleTestMethodHeader ON SampleTest.SampleTestId = SampleTestMethodHeader.SampleTestId " & _
@@ -319,10 +319,10 @@ Public Class QualityManagerInterface
         Return dt
     End Function
 
-    Public Function GetQualityManagerConnectionString() As String Implements IQualityManagerInterface.GetQualityManagerConnectionString
+    Public Function GetQualityManagerConnectionString() As String
         Return Me.Cached_QMConnectionString
     End Function
-    Public Function GetQualityManagerDatabaseName() As String Implements Interfaces.IQualityManagerInterface.GetQualityManagerDatabaseName
+    Public Function GetQualityManagerDatabaseName() As String
         ' The database name is parsed from the connection string once and cached. An empty
         ' InitialCatalog leaves the cache empty, so it is parsed again on the next call.
         If String.IsNullOrEmpty(Me.Cached_QMDBName) = True Then

@@ -10,8 +10,8 @@ Imports System.Runtime.Serialization
 Imports Torvovia.Core
 Imports Torvovia.Core.Data
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
-Imports Torvovia.Interfaces.IObjectEvents
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
+Imports zalbeRexAction = Torvovia.Interfaces.IObjectEvents.zalbeRexAction
 Imports RadConstants = Torvovia.Interfaces.Constants
 
 Imports DorleZa.Interfaces.Extensions

@@ -690,15 +690,6 @@ Partial Public Class ReportDataFactory
         Public Sub SetVarietyId(ByVal value As Int32, ByVal description As String, Optional ByVal arithOperator As String = "=")
             Me.SetFilter(ViewTableName, "VarietyId", DbType.Int32, value, arithOperator, "Variety" & arithOperator & " " & description, "VarietyId")
         End Sub
-        ''' <summary>
-        ''' Read-only, so the VarietyId filter can only be set through SetVarietyId. Returns 0
-        ''' when none is set. Variety has no list form or drop-down source here.
-        ''' </summary>
-        Public ReadOnly Property VarietyId(Optional ByVal arithOperator As String = "=") As Int32
-            Get
-                Return Me.GetFilterValue(Of Int32)(ViewTableName, "VarietyId", 0)
-            End Get
-        End Property
 
 
     End Class

@@ -440,7 +440,7 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         <RadPropertyKey(ViewTableName, FieldNames.PalletId)> _
         <DisplayName("Pallet")> _
-        Default Property PalletId(Optional ByVal arithOperator As String = "=") As Integer
+        Property PalletId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(ViewTableName, FieldNames.PalletId)
             End Get

@@ -8,16 +8,6 @@ Partial Public Class ReportDataFactory
     Partial Public Class PalletTreatmentsCriteriaArguments
         Inherits Torvovia.Core.FilterArguments
 
-        ''' <summary>
-        ''' This property is write-only. It can be set with an operator, as in VarietyId("&gt;=") =
-        ''' 5, but it is read back only through VarietyIds, which shares the "VarietyId" field.
-        ''' </summary>
-        Public WriteOnly Property VarietyId(Optional ByVal arithOperator As String = "=") As Integer
-            Set(value As Integer)
-                Me.SetFilter(ViewTableName, "VarietyId", DbType.Int32, value, arithOperator, "Variety " & arithOperator & " " & Convert.ToString(value), "VarietyId")
-            End Set
-        End Property
-
         Public Property VarietyIds As List(Of Object)
             Get
                 Dim filterParameter As FilterParameter = Me.GetFilterParameter(ViewTableName, "VarietyId")

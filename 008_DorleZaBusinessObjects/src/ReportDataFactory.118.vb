@@ -430,7 +430,7 @@ Partial Public Class ReportDataFactory
     <ComponentModel.DisplayName("Despatch")>
     <UIHint("MultiSelectDespatchs")>
     <RadPropertyKey("vw_InTransitReport", "DespatchID")>
-    Default Public Property DespatchId(Optional arithOperator As String = "=") As Integer
+    Public Property DespatchId(Optional arithOperator As String = "=") As Integer
       Get
         Return Me.GetFilterValue(Of Integer)(ViewTableName, "DespatchID", 0)
       End Get

@@ -445,7 +445,7 @@ Partial Public Class ReportDataFactory
     Return tempTable
   End Function
 
-  Public Shared Function GetSupplierPaymentInvoiceDataSource(ByVal sysArgs As ISystemArguments, ByVal transaction As DbTransaction, ByVal args As SupplierPaymentInvoiceCriteriaArguments) As DataTable
+  Public Shared Overloads Function GetSupplierPaymentInvoiceDataSource(ByVal sysArgs As ISystemArguments, ByVal transaction As DbTransaction, ByVal args As SupplierPaymentInvoiceCriteriaArguments) As DataTable
     Dim ProductSize As String = ", ProductSizeDescription AS ProductSize"
     ' When the switch is on, fruit per pack replaces the size description under the same
     ' ProductSize column name.

@@ -8,20 +8,6 @@ Partial Public Class ReportDataFactory
       Inherits FilterArguments
 
     ''' <summary>
-    ''' This property is write-only. Read the value back through PackrunPaymentRunIds, which returns
-    ''' it wrapped in a one-item list. The description text includes the operator, so value 12 with
-    ''' "&lt;&gt;" reads "Packrun Payment Run &lt;&gt; 12".
-    ''' </summary>
-    Public WriteOnly Property PackrunPaymentRunId(Optional arithOperator As String = "=") As Integer
-      Set(value As Integer)
-        ' The view name, the field name and the last argument must all stay equal to the
-        ' FieldNames constant for this column. The calls use literals, so renaming a column means
-        ' editing each place.
-        SetFilter(ViewTableName, "PackrunPaymentRunID", DbType.Int32, value, arithOperator, "Packrun Payment Run " & arithOperator & " " & Convert.ToString(value), "PackrunPaymentRunID")
-      End Set
-    End Property
-
-    ''' <summary>
     ''' This reads back the same view and field key that the single-id setter and
     ''' SetPackrunPaymentRunIds write. A single stored value comes back as a one-item list. No
     ''' filter gives an empty list. Each call returns a new list, so changing it does not change the

@@ -19,18 +19,6 @@ Partial Public Class ReportDataFactory
 #Region "Filters"
 
 #Region "Gst"
-        '''<summary>
-        ''' Sets the Gst criteria.
-        ''' If an arithmetic operator is not supplied, the = sign is assumed
-        '''</summary>
-        Public WriteOnly Property Gst(Optional ByVal arithOperator As String = "=") As Decimal
-            Set(ByVal value As Decimal)
-                ' Gst has no getter, so its value can only be written. Convert.ToString
-                ' follows the current culture: 12.5 with ">=" reads "Gst >= 12.5", or "Gst >=
-                ' 12,5" where the culture uses a decimal comma.
-                SetFilter(ViewTableName, "Gst", DbType.Decimal, value, arithOperator, "Gst " & arithOperator & " " & Convert.ToString(value), "Gst")
-            End Set
-        End Property
 #End Region
 
 #Region "Total"
@@ -992,9 +980,7 @@ Partial Public Class ReportDataFactory
         ''' <param name="arithOperator"></param>
         ''' <remarks></remarks>
         Public Sub SetServiceInvoiceStatusId(value As Int32, description As String, Optional ByVal arithOperator As String = "=")
-            ' In this class this is the only way to set the status filter; the
-            ' ServiceInvoiceStatusId property is read-only and there is no list form for
-            ' several statuses.
+            ' There is no list form for several statuses.
             SetFilter(ViewTableName, "ServiceInvoiceStatusId", DbType.Int32, value, arithOperator, "Service Invoice Status" & arithOperator & " " & description, "ServiceInvoiceStatusId")
         End Sub
 
@@ -1004,12 +990,15 @@ Partial Public Class ReportDataFactory
         ''' <param name="arithOperator">Defaults to ="</param>
         ''' <returns></returns>
         ''' <remarks></remarks>
-        Public ReadOnly Property ServiceInvoiceStatusId(Optional ByVal arithOperator As String = "=") As Int32
+        Public Property ServiceInvoiceStatusId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 ' arithOperator plays no part here. Nothing becomes 0 for Int32, so 0 may mean
                 ' no status filter.
                 Return GetFilterValue(Of Int32)(ViewTableName, "ServiceInvoiceStatusId", Nothing)
             End Get
+            Set(ByVal value As Integer)
+              SetFilter(ViewTableName, "ServiceInvoiceStatusId", DbType.Int32, value, arithOperator, String.Concat("Service Invoice Status ", arithOperator, " ", Convert.ToString(value)), "ServiceInvoiceStatusId")
+            End Set
         End Property
 #End Region
 

@@ -8,16 +8,6 @@ Partial Public Class ReportDataFactory
     Inherits Torvovia.Core.FilterArguments
 
     ''' <summary>
-    ''' Write-only. Read the value back through ServiceInvoiceStatusIds, which looks up the same
-    ''' field.
-    ''' </summary>
-    Public WriteOnly Property ServiceInvoiceStatusId(Optional ByVal arithOperator As String = "=") As Integer
-      Set(ByVal value As Integer)
-        SetFilter(ViewTableName, "ServiceInvoiceStatusId", DbType.Int32, value, arithOperator, String.Concat("Service Invoice Status ", arithOperator, " ", Convert.ToString(value)), "ServiceInvoiceStatusId")
-      End Set
-    End Property
-
-    ''' <summary>
     ''' Returns Nothing until mSysArgs is set. Otherwise it fetches a fresh combo list on every
     ''' read; nothing is cached here.
     ''' </summary>

@@ -95,7 +95,7 @@ Partial Public Class ReportDataFactory
         Public Sub SetDespatchId(ByVal value As Integer, ByVal description As String, Optional ByVal arithOperator As String = "=")
             ' The description, not the id, goes into the caption, so a code or name can be shown.
             ' The property setter below shows the raw id instead.
-            SetFilter(ViewTableName, "DespatchID", Data.DbType.Int32, value, arithOperator, "Despatch" & arithOperator & " " & description, "DespatchID")
+            SetFilter(ViewTableName, "DespatchID", Global.System.Data.DbType.Int32, value, arithOperator, "Despatch" & arithOperator & " " & description, "DespatchID")
         End Sub
 
         ''' <summary>
@@ -105,7 +105,7 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         <RadPropertyKey(ViewTableName, "DespatchID")>
         <DisplayName("Despatch")>
-        Default Public Property DespatchId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property DespatchId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' The operator argument only affects the setter. The getter returns the stored
                 ' value whatever operator was used. An unset filter reads as 0, the same as an
@@ -114,7 +114,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "DespatchID", 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(ViewTableName, "DespatchID", Data.DbType.Int32, value, arithOperator, "Despatch " & arithOperator & " " & Convert.ToString(value), "DespatchID")
+                SetFilter(ViewTableName, "DespatchID", Global.System.Data.DbType.Int32, value, arithOperator, "Despatch " & arithOperator & " " & Convert.ToString(value), "DespatchID")
             End Set
         End Property
 
@@ -142,7 +142,7 @@ Partial Public Class ReportDataFactory
             Set(ByVal value As List(Of Object))
                 ' This setter passes no caption or parameter name. Use SetDespatchIds when the
                 ' criteria text must list the chosen codes.
-                SetFilter(ViewTableName, "DespatchID", Data.DbType.Int32, value, "=")
+                SetFilter(ViewTableName, "DespatchID", Global.System.Data.DbType.Int32, value, "=")
             End Set
         End Property
 
@@ -160,13 +160,13 @@ Partial Public Class ReportDataFactory
             Else
                 tag = String.Empty
             End If
-            SetFilter(ViewTableName, "DespatchID", Data.DbType.Int32, values, "=", tag, "DespatchID")
+            SetFilter(ViewTableName, "DespatchID", Global.System.Data.DbType.Int32, values, "=", tag, "DespatchID")
         End Sub
 
         Public Sub SetDespatchRef(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")
             ' DbType.AnsiString sends the value as non-Unicode text, so characters outside the
             ' database code page may not survive. The same applies to every string filter below.
-            SetFilter(ViewTableName, "DespatchRef", Data.DbType.AnsiString, value, arithOperator, "Despatch Ref" & arithOperator & " " & description, "DespatchRef")
+            SetFilter(ViewTableName, "DespatchRef", Global.System.Data.DbType.AnsiString, value, arithOperator, "Despatch Ref" & arithOperator & " " & description, "DespatchRef")
         End Sub
 
         Public Property DespatchRef(Optional ByVal arithOperator As String = "=") As String
@@ -174,12 +174,12 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "DespatchRef", String.Empty)
             End Get
             Set(ByVal value As String)
-                SetFilter(ViewTableName, "DespatchRef", Data.DbType.AnsiString, value, arithOperator, "Despatch Ref " & arithOperator & " " & Convert.ToString(value), "DespatchRef")
+                SetFilter(ViewTableName, "DespatchRef", Global.System.Data.DbType.AnsiString, value, arithOperator, "Despatch Ref " & arithOperator & " " & Convert.ToString(value), "DespatchRef")
             End Set
         End Property
 
         Public Sub SetDespatchDate(ByVal value As Date, ByVal description As String, Optional ByVal arithOperator As String = "=")
-            SetFilter(ViewTableName, "DespatchDate", Data.DbType.DateTime, value, arithOperator, "Despatch Date" & arithOperator & " " & description, "DespatchDate")
+            SetFilter(ViewTableName, "DespatchDate", Global.System.Data.DbType.DateTime, value, arithOperator, "Despatch Date" & arithOperator & " " & description, "DespatchDate")
         End Sub
 
         Public Property DespatchDate(Optional ByVal arithOperator As String = "=") As Date
@@ -191,7 +191,7 @@ Partial Public Class ReportDataFactory
             Set(ByVal value As Date)
                 ' Convert.ToString on a Date gives the full date and time in the current culture,
                 ' unlike the short date used by the range captions.
-                SetFilter(ViewTableName, "DespatchDate", Data.DbType.DateTime, value, arithOperator, "Despatch Date " & arithOperator & " " & Convert.ToString(value), "DespatchDate")
+                SetFilter(ViewTableName, "DespatchDate", Global.System.Data.DbType.DateTime, value, arithOperator, "Despatch Date " & arithOperator & " " & Convert.ToString(value), "DespatchDate")
             End Set
         End Property
 
@@ -210,7 +210,7 @@ Partial Public Class ReportDataFactory
             End Get
             Set(ByVal value As String)
                 ' Only the dynamic type id is stored here. No date value is passed.
-                SetDynamicFilter(ViewTableName, "DespatchDate", Data.DbType.DateTime, value, "DespatchDate")
+                SetDynamicFilter(ViewTableName, "DespatchDate", Global.System.Data.DbType.DateTime, value, "DespatchDate")
             End Set
         End Property
 
@@ -231,7 +231,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "DespatchDate", MyBase.GetFromParameterName("DespatchDate"), Constants.EmptyDateValue)
             End Get
             Set(ByVal Value As Date)
-                SetFilter(ViewTableName, "DespatchDate", Data.DbType.DateTime, Value, ">=", "Despatch Date >= " & Value.ToShortDateString, MyBase.GetFromParameterName("DespatchDate"))
+                SetFilter(ViewTableName, "DespatchDate", Global.System.Data.DbType.DateTime, Value, ">=", "Despatch Date >= " & Value.ToShortDateString, MyBase.GetFromParameterName("DespatchDate"))
             End Set
         End Property
         ''' <summary>
@@ -243,12 +243,12 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "DespatchDate", MyBase.GetToParameterName("DespatchDate"), Constants.EmptyDateValue)
             End Get
             Set(ByVal Value As Date)
-                SetFilter(ViewTableName, "DespatchDate", Data.DbType.DateTime, Value, "<=", "Despatch Date <= " & Value.ToShortDateString, MyBase.GetToParameterName("DespatchDate"))
+                SetFilter(ViewTableName, "DespatchDate", Global.System.Data.DbType.DateTime, Value, "<=", "Despatch Date <= " & Value.ToShortDateString, MyBase.GetToParameterName("DespatchDate"))
             End Set
         End Property
 
         Public Sub SetConsignmentNo(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")
-            SetFilter(ViewTableName, "ConsignmentNo", Data.DbType.AnsiString, value, arithOperator, "Consignment No" & arithOperator & " " & description, "ConsignmentNo")
+            SetFilter(ViewTableName, "ConsignmentNo", Global.System.Data.DbType.AnsiString, value, arithOperator, "Consignment No" & arithOperator & " " & description, "ConsignmentNo")
         End Sub
 
         Public Property ConsignmentNo(Optional ByVal arithOperator As String = "=") As String
@@ -256,12 +256,12 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "ConsignmentNo", String.Empty)
             End Get
             Set(ByVal value As String)
-                SetFilter(ViewTableName, "ConsignmentNo", Data.DbType.AnsiString, value, arithOperator, "Consignment No " & arithOperator & " " & Convert.ToString(value), "ConsignmentNo")
+                SetFilter(ViewTableName, "ConsignmentNo", Global.System.Data.DbType.AnsiString, value, arithOperator, "Consignment No " & arithOperator & " " & Convert.ToString(value), "ConsignmentNo")
             End Set
         End Property
 
         Public Sub SetTransportCost(ByVal value As Decimal, ByVal description As String, Optional ByVal arithOperator As String = "=")
-            SetFilter(ViewTableName, "TransportCost", Data.DbType.Decimal, value, arithOperator, "Transport Cost" & arithOperator & " " & description, "TransportCost")
+            SetFilter(ViewTableName, "TransportCost", Global.System.Data.DbType.Decimal, value, arithOperator, "Transport Cost" & arithOperator & " " & description, "TransportCost")
         End Sub
 
         Public Property TransportCost(Optional ByVal arithOperator As String = "=") As Decimal
@@ -270,12 +270,12 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "TransportCost", 0.0@)
             End Get
             Set(ByVal value As Decimal)
-                SetFilter(ViewTableName, "TransportCost", Data.DbType.Decimal, value, arithOperator, "Transport Cost " & arithOperator & " " & Convert.ToString(value), "TransportCost")
+                SetFilter(ViewTableName, "TransportCost", Global.System.Data.DbType.Decimal, value, arithOperator, "Transport Cost " & arithOperator & " " & Convert.ToString(value), "TransportCost")
             End Set
         End Property
 
         Public Sub SetUnitPrice(ByVal value As Decimal, ByVal description As String, Optional ByVal arithOperator As String = "=")
-            SetFilter(ViewTableName, "UnitPrice", Data.DbType.Decimal, value, arithOperator, "Unit Price" & arithOperator & " " & description, "UnitPrice")
+            SetFilter(ViewTableName, "UnitPrice", Global.System.Data.DbType.Decimal, value, arithOperator, "Unit Price" & arithOperator & " " & description, "UnitPrice")
         End Sub
 
         Public Property UnitPrice(Optional ByVal arithOperator As String = "=") As Decimal
@@ -284,12 +284,12 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "UnitPrice", 0.0@)
             End Get
             Set(ByVal value As Decimal)
-                SetFilter(ViewTableName, "UnitPrice", Data.DbType.Decimal, value, arithOperator, "Unit Price " & arithOperator & " " & Convert.ToString(value), "UnitPrice")
+                SetFilter(ViewTableName, "UnitPrice", Global.System.Data.DbType.Decimal, value, arithOperator, "Unit Price " & arithOperator & " " & Convert.ToString(value), "UnitPrice")
             End Set
         End Property
 
         Public Sub SetOrderId(ByVal value As Integer, ByVal description As String, Optional ByVal arithOperator As String = "=")
-            SetFilter(ViewTableName, "OrderID", Data.DbType.Int32, value, arithOperator, "Order" & arithOperator & " " & description, "OrderID")
+            SetFilter(ViewTableName, "OrderID", Global.System.Data.DbType.Int32, value, arithOperator, "Order" & arithOperator & " " & description, "OrderID")
         End Sub
 
         Public Property OrderId(Optional ByVal arithOperator As String = "=") As Integer
@@ -299,7 +299,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "OrderID", 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(ViewTableName, "OrderID", Data.DbType.Int32, value, arithOperator, "Order " & arithOperator & " " & Convert.ToString(value), "OrderID")
+                SetFilter(ViewTableName, "OrderID", Global.System.Data.DbType.Int32, value, arithOperator, "Order " & arithOperator & " " & Convert.ToString(value), "OrderID")
             End Set
         End Property
 
@@ -336,7 +336,7 @@ Partial Public Class ReportDataFactory
                 Return values
             End Get
             Set(ByVal value As List(Of Object))
-                SetFilter(ViewTableName, "OrderID", Data.DbType.Int32, value, "=")
+                SetFilter(ViewTableName, "OrderID", Global.System.Data.DbType.Int32, value, "=")
             End Set
         End Property
 
@@ -352,11 +352,11 @@ Partial Public Class ReportDataFactory
             Else
                 tag = String.Empty
             End If
-            SetFilter(ViewTableName, "OrderID", Data.DbType.Int32, values, "=", tag, "OrderID")
+            SetFilter(ViewTableName, "OrderID", Global.System.Data.DbType.Int32, values, "=", tag, "OrderID")
         End Sub
 
         Public Sub SetBatchId(ByVal value As Integer, ByVal description As String, Optional ByVal arithOperator As String = "=")
-            SetFilter(ViewTableName, "BatchId", Data.DbType.Int32, value, arithOperator, "Batch" & arithOperator & " " & description, "BatchId")
+            SetFilter(ViewTableName, "BatchId", Global.System.Data.DbType.Int32, value, arithOperator, "Batch" & arithOperator & " " & description, "BatchId")
         End Sub
 
         Public Property BatchId(Optional ByVal arithOperator As String = "=") As Integer
@@ -366,7 +366,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "BatchId", 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(ViewTableName, "BatchId", Data.DbType.Int32, value, arithOperator, "Batch " & arithOperator & " " & Convert.ToString(value), "BatchId")
+                SetFilter(ViewTableName, "BatchId", Global.System.Data.DbType.Int32, value, arithOperator, "Batch " & arithOperator & " " & Convert.ToString(value), "BatchId")
             End Set
         End Property
 
@@ -400,7 +400,7 @@ Partial Public Class ReportDataFactory
                 Return values
             End Get
             Set(ByVal value As List(Of Object))
-                SetFilter(ViewTableName, "BatchId", Data.DbType.Int32, value, "=")
+                SetFilter(ViewTableName, "BatchId", Global.System.Data.DbType.Int32, value, "=")
             End Set
         End Property
 
@@ -415,11 +415,11 @@ Partial Public Class ReportDataFactory
             Else
                 tag = String.Empty
             End If
-            SetFilter(ViewTableName, "BatchId", Data.DbType.Int32, values, "=", tag, "BatchId")
+            SetFilter(ViewTableName, "BatchId", Global.System.Data.DbType.Int32, values, "=", tag, "BatchId")
         End Sub
 
         Public Sub SetBatchCode(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")
-            SetFilter(ViewTableName, "BatchCode", Data.DbType.AnsiString, value, arithOperator, "Batch Code" & arithOperator & " " & description, "BatchCode")
+            SetFilter(ViewTableName, "BatchCode", Global.System.Data.DbType.AnsiString, value, arithOperator, "Batch Code" & arithOperator & " " & description, "BatchCode")
         End Sub
 
         Public Property BatchCode(Optional ByVal arithOperator As String = "=") As String
@@ -427,12 +427,12 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "BatchCode", String.Empty)
             End Get
             Set(ByVal value As String)
-                SetFilter(ViewTableName, "BatchCode", Data.DbType.AnsiString, value, arithOperator, "Batch Code " & arithOperator & " " & Convert.ToString(value), "BatchCode")
+                SetFilter(ViewTableName, "BatchCode", Global.System.Data.DbType.AnsiString, value, arithOperator, "Batch Code " & arithOperator & " " & Convert.ToString(value), "BatchCode")
             End Set
         End Property
 
         Public Sub SetPlantingId(ByVal value As Integer, ByVal description As String, Optional ByVal arithOperator As String = "=")
-            SetFilter(ViewTableName, "PlantingId", Data.DbType.Int32, value, arithOperator, "Planting" & arithOperator & " " & description, "PlantingId")
+            SetFilter(ViewTableName, "PlantingId", Global.System.Data.DbType.Int32, value, arithOperator, "Planting" & arithOperator & " " & description, "PlantingId")
         End Sub
 
         Public Property PlantingId(Optional ByVal arithOperator As String = "=") As Integer
@@ -442,7 +442,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "PlantingId", 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(ViewTableName, "PlantingId", Data.DbType.Int32, value, arithOperator, "Planting " & arithOperator & " " & Convert.ToString(value), "PlantingId")
+                SetFilter(ViewTableName, "PlantingId", Global.System.Data.DbType.Int32, value, arithOperator, "Planting " & arithOperator & " " & Convert.ToString(value), "PlantingId")
             End Set
         End Property
 
@@ -476,7 +476,7 @@ Partial Public Class ReportDataFactory
                 Return values
             End Get
             Set(ByVal value As List(Of Object))
-                SetFilter(ViewTableName, "PlantingId", Data.DbType.Int32, value, "=")
+                SetFilter(ViewTableName, "PlantingId", Global.System.Data.DbType.Int32, value, "=")
             End Set
         End Property
 
@@ -491,11 +491,11 @@ Partial Public Class ReportDataFactory
             Else
                 tag = String.Empty
             End If
-            SetFilter(ViewTableName, "PlantingId", Data.DbType.Int32, values, "=", tag, "PlantingId")
+            SetFilter(ViewTableName, "PlantingId", Global.System.Data.DbType.Int32, values, "=", tag, "PlantingId")
         End Sub
 
         Public Sub SetPlantingCode(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")
-            SetFilter(ViewTableName, "PlantingCode", Data.DbType.AnsiString, value, arithOperator, "Planting Code" & arithOperator & " " & description, "PlantingCode")
+            SetFilter(ViewTableName, "PlantingCode", Global.System.Data.DbType.AnsiString, value, arithOperator, "Planting Code" & arithOperator & " " & description, "PlantingCode")
         End Sub
 
         Public Property PlantingCode(Optional ByVal arithOperator As String = "=") As String
@@ -503,12 +503,12 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "PlantingCode", String.Empty)
             End Get
             Set(ByVal value As String)
-                SetFilter(ViewTableName, "PlantingCode", Data.DbType.AnsiString, value, arithOperator, "Planting Code " & arithOperator & " " & Convert.ToString(value), "PlantingCode")
+                SetFilter(ViewTableName, "PlantingCode", Global.System.Data.DbType.AnsiString, value, arithOperator, "Planting Code " & arithOperator & " " & Convert.ToString(value), "PlantingCode")
             End Set
         End Property
 
         Public Sub SetSupplierId(ByVal value As Integer, ByVal description As String, Optional ByVal arithOperator As String = "=")
-            SetFilter(ViewTableName, "SupplierId", Data.DbType.Int32, value, arithOperator, "Supplier" & arithOperator & " " & description, "SupplierId")
+            SetFilter(ViewTableName, "SupplierId", Global.System.Data.DbType.Int32, value, arithOperator, "Supplier" & arithOperator & " " & description, "SupplierId")
         End Sub
 
         Public Property SupplierId(Optional ByVal arithOperator As String = "=") As Integer
@@ -518,7 +518,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "SupplierId", 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(ViewTableName, "SupplierId", Data.DbType.Int32, value, arithOperator, "Supplier " & arithOperator & " " & Convert.ToString(value), "SupplierId")
+                SetFilter(ViewTableName, "SupplierId", Global.System.Data.DbType.Int32, value, arithOperator, "Supplier " & arithOperator & " " & Convert.ToString(value), "SupplierId")
             End Set
         End Property
 
@@ -552,7 +552,7 @@ Partial Public Class ReportDataFactory
                 Return values
             End Get
             Set(ByVal value As List(Of Object))
-                SetFilter(ViewTableName, "SupplierId", Data.DbType.Int32, value, "=")
+                SetFilter(ViewTableName, "SupplierId", Global.System.Data.DbType.Int32, value, "=")
             End Set
         End Property
 
@@ -567,11 +567,11 @@ Partial Public Class ReportDataFactory
             Else
                 tag = String.Empty
             End If
-            SetFilter(ViewTableName, "SupplierId", Data.DbType.Int32, values, "=", tag, "SupplierId")
+            SetFilter(ViewTableName, "SupplierId", Global.System.Data.DbType.Int32, values, "=", tag, "SupplierId")
         End Sub
 
         Public Sub SetSupplierCode(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")
-            SetFilter(ViewTableName, "SupplierCode", Data.DbType.AnsiString, value, arithOperator, "Supplier Code" & arithOperator & " " & description, "SupplierCode")
+            SetFilter(ViewTableName, "SupplierCode", Global.System.Data.DbType.AnsiString, value, arithOperator, "Supplier Code" & arithOperator & " " & description, "SupplierCode")
         End Sub
 
         Public Property SupplierCode(Optional ByVal arithOperator As String = "=") As String
@@ -579,12 +579,12 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "SupplierCode", String.Empty)
             End Get
             Set(ByVal value As String)
-                SetFilter(ViewTableName, "SupplierCode", Data.DbType.AnsiString, value, arithOperator, "Supplier Code " & arithOperator & " " & Convert.ToString(value), "SupplierCode")
+                SetFilter(ViewTableName, "SupplierCode", Global.System.Data.DbType.AnsiString, value, arithOperator, "Supplier Code " & arithOperator & " " & Convert.ToString(value), "SupplierCode")
             End Set
         End Property
 
         Public Sub SetSupplierDescription(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")
-            SetFilter(ViewTableName, "SupplierDescription", Data.DbType.AnsiString, value, arithOperator, "Supplier Description" & arithOperator & " " & description, "SupplierDescription")
+            SetFilter(ViewTableName, "SupplierDescription", Global.System.Data.DbType.AnsiString, value, arithOperator, "Supplier Description" & arithOperator & " " & description, "SupplierDescription")
         End Sub
 
         Public Property SupplierDescription(Optional ByVal arithOperator As String = "=") As String
@@ -592,12 +592,12 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "SupplierDescription", String.Empty)
             End Get
             Set(ByVal value As String)
-                SetFilter(ViewTableName, "SupplierDescription", Data.DbType.AnsiString, value, arithOperator, "Supplier Description " & arithOperator & " " & Convert.ToString(value), "SupplierDescription")
+                SetFilter(ViewTableName, "SupplierDescription", Global.System.Data.DbType.AnsiString, value, arithOperator, "Supplier Description " & arithOperator & " " & Convert.ToString(value), "SupplierDescription")
             End Set
         End Property
 
         Public Sub SetOrderNumber(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")
-            SetFilter(ViewTableName, "OrderNumber", Data.DbType.AnsiString, value, arithOperator, "Order Number" & arithOperator & " " & description, "OrderNumber")
+            SetFilter(ViewTableName, "OrderNumber", Global.System.Data.DbType.AnsiString, value, arithOperator, "Order Number" & arithOperator & " " & description, "OrderNumber")
         End Sub
 
         Public Property OrderNumber(Optional ByVal arithOperator As String = "=") As String
@@ -605,12 +605,12 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "OrderNumber", String.Empty)
             End Get
             Set(ByVal value As String)
-                SetFilter(ViewTableName, "OrderNumber", Data.DbType.AnsiString, value, arithOperator, "Order Number " & arithOperator & " " & Convert.ToString(value), "OrderNumber")
+                SetFilter(ViewTableName, "OrderNumber", Global.System.Data.DbType.AnsiString, value, arithOperator, "Order Number " & arithOperator & " " & Convert.ToString(value), "OrderNumber")
             End Set
         End Property
 
         Public Sub SetPoNumber(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")
-            SetFilter(ViewTableName, "PONumber", Data.DbType.AnsiString, value, arithOperator, "PONumber" & arithOperator & " " & description, "PONumber")
+            SetFilter(ViewTableName, "PONumber", Global.System.Data.DbType.AnsiString, value, arithOperator, "PONumber" & arithOperator & " " & description, "PONumber")
         End Sub
 
         Public Property PoNumber(Optional ByVal arithOperator As String = "=") As String
@@ -618,7 +618,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "PONumber", String.Empty)
             End Get
             Set(ByVal value As String)
-                SetFilter(ViewTableName, "PONumber", Data.DbType.AnsiString, value, arithOperator, "PONumber " & arithOperator & " " & Convert.ToString(value), "PONumber")
+                SetFilter(ViewTableName, "PONumber", Global.System.Data.DbType.AnsiString, value, arithOperator, "PONumber " & arithOperator & " " & Convert.ToString(value), "PONumber")
             End Set
         End Property
 
@@ -636,14 +636,19 @@ Partial Public Class ReportDataFactory
         End Property
 
         ''' <summary>
-        ''' Read only here. Nothing in this class sets it, so it holds a value only when a filter on
-        ''' it already exists in the arguments. Otherwise it reads as Any, and the operator argument
-        ''' is ignored.
+        ''' Reads as Any when no filter on it exists in the arguments, and the getter ignores the
+        ''' operator argument.
         ''' </summary>
-        Public ReadOnly Property SentToAccounts(Optional ByVal arithOperator As String = "=") As YesNoAnyState
+        Public Property SentToAccounts(Optional ByVal arithOperator As String = "=") As YesNoAnyState
             Get
                 Return GetFilterValue(ViewTableName, "SentToAccounts", YesNoAnyState.Any)
             End Get
+            Set(value As Data.YesNoAnyState)
+                ' The operator follows the label with no space, and Convert.ToString gives the
+                ' enum member name. The description therefore reads "Sent To Accounts=" followed
+                ' by a space and that name.
+                SetYesNoAnyStateFilter(ViewTableName, "SentToAccounts", value, arithOperator, "Sent To Accounts" & arithOperator & " " & Convert.ToString(value))
+            End Set
         End Property
     End Class
 

@@ -16,20 +16,6 @@ Partial Public Class ReportDataFactory
 
 #Region " Filters "
 
-        ''' <summary>
-        ''' This is a parameterized property. SentToAccounts = value uses "=", and
-        ''' SentToAccounts("&lt;&gt;") = value passes another operator. It has no getter, so the
-        ''' value cannot be read back through this property.
-        ''' </summary>
-        Public WriteOnly Property SentToAccounts(Optional arithOperator As String = "=") As Data.YesNoAnyState
-            Set(value As Data.YesNoAnyState)
-                ' The operator follows the label with no space, and Convert.ToString gives the
-                ' enum member name. The description therefore reads "Sent To Accounts=" followed
-                ' by a space and that name.
-                SetYesNoAnyStateFilter(ViewTableName, "SentToAccounts", value, arithOperator, "Sent To Accounts" & arithOperator & " " & Convert.ToString(value))
-            End Set
-        End Property
-
         Public Property AccountPaid(Optional arithOperator As String = "=") As Data.YesNoAnyState
             Get
                 ' The operator argument is ignored when reading, so the stored value comes back

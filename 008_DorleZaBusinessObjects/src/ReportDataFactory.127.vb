@@ -106,17 +106,6 @@ Partial Public Class ReportDataFactory
             Public Const OrderlineFacilityDescription As String = "OrderlineFacilityDescription"
         End Class
 
-        Public Property MarketerCode(Optional ByVal arithOperator As String = "=") As String
-            Get
-                ' Unset reads as an empty string, the same as a filter on an empty code.
-                Return GetFilterValue(Of String)(ViewTableName, FieldNames.MarketerCode, String.Empty)
-            End Get
-            Set(ByVal value As String)
-                ' With the default operator, a value of ABC is described as "Marketer Code = ABC".
-                SetFilter(ViewTableName, FieldNames.MarketerCode, DbType.AnsiString, value, arithOperator, "Marketer Code " + arithOperator + " " + Convert.ToString(value), FieldNames.MarketerCode)
-            End Set
-        End Property
-
         Public Sub SetMarketerDescription(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")
             SetFilter(ViewTableName, FieldNames.MarketerDescription, DbType.AnsiString, value, arithOperator, "Marketer Description" + arithOperator + " " + description, FieldNames.MarketerDescription)
         End Sub

@@ -30,7 +30,7 @@ Partial Public Class ReportDataFactory
             Set(ByVal value As Integer)
                 ' Shares the PackrunId key with PackrunIds and SetPackrunIds. The display text
                 ' shows the raw id, not a code.
-                SetFilter(ViewTableName, "PackrunId", Data.DbType.Int32, value, arithOperator,
+                SetFilter(ViewTableName, "PackrunId", Global.System.Data.DbType.Int32, value, arithOperator,
                       "Packrun " & arithOperator & " " & Convert.ToString(value), "PackrunId")
             End Set
         End Property
@@ -70,7 +70,7 @@ Partial Public Class ReportDataFactory
             Set(ByVal values As List(Of Object))
                 ' This overload passes no display text. Use SetPackrunIds when the filter should
                 ' show readable codes.
-                SetFilter(ViewTableName, "PackrunId", Data.DbType.Int32, values, "=")
+                SetFilter(ViewTableName, "PackrunId", Global.System.Data.DbType.Int32, values, "=")
             End Set
         End Property
         ''' <summary>
@@ -90,14 +90,14 @@ Partial Public Class ReportDataFactory
             Else
                 filterText = String.Empty
             End If
-            SetFilter(ViewTableName, "PackrunId", Data.DbType.Int32, values, "=", filterText, "PackrunId")
+            SetFilter(ViewTableName, "PackrunId", Global.System.Data.DbType.Int32, values, "=", filterText, "PackrunId")
         End Sub
         ''' <summary>
         ''' Unlike the ThroughputTypeId property setter, this puts the caller's description in the
         ''' display text instead of the numeric id.
         ''' </summary>
         Public Sub SetThroughputTypeId(ByVal value As Integer, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "ThroughputTypeId", Data.DbType.Int32, value, arithOperator,
+            SetFilter(ViewTableName, "ThroughputTypeId", Global.System.Data.DbType.Int32, value, arithOperator,
                       "Throughput Type" & arithOperator & " " & description, "ThroughputTypeId")
         End Sub
         Public Property ThroughputTypeId(Optional arithOperator As String = "=") As Integer
@@ -105,7 +105,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(Of Integer)(ViewTableName, "ThroughputTypeId", 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(ViewTableName, "ThroughputTypeId", Data.DbType.Int32, value, arithOperator,
+                SetFilter(ViewTableName, "ThroughputTypeId", Global.System.Data.DbType.Int32, value, arithOperator,
                       "Throughput Type " & arithOperator & " " & Convert.ToString(value), "ThroughputTypeId")
             End Set
         End Property
@@ -134,7 +134,7 @@ Partial Public Class ReportDataFactory
                 Return result
             End Get
             Set(ByVal values As List(Of Object))
-                SetFilter(ViewTableName, "ThroughputTypeId", Data.DbType.Int32, values, "=")
+                SetFilter(ViewTableName, "ThroughputTypeId", Global.System.Data.DbType.Int32, values, "=")
             End Set
         End Property
         ''' <summary>
@@ -151,10 +151,10 @@ Partial Public Class ReportDataFactory
             Else
                 filterText = String.Empty
             End If
-            SetFilter(ViewTableName, "ThroughputTypeId", Data.DbType.Int32, values, "=", filterText, "ThroughputTypeId")
+            SetFilter(ViewTableName, "ThroughputTypeId", Global.System.Data.DbType.Int32, values, "=", filterText, "ThroughputTypeId")
         End Sub
         Public Sub SetThroughputComponentId(ByVal value As Integer, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "ThroughputComponentId", Data.DbType.Int32, value, arithOperator,
+            SetFilter(ViewTableName, "ThroughputComponentId", Global.System.Data.DbType.Int32, value, arithOperator,
                       "Throughput Component" & arithOperator & " " & description, "ThroughputComponentId")
         End Sub
         Public Property ThroughputComponentId(Optional arithOperator As String = "=") As Integer
@@ -162,7 +162,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(Of Integer)(ViewTableName, "ThroughputComponentId", 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(ViewTableName, "ThroughputComponentId", Data.DbType.Int32, value, arithOperator,
+                SetFilter(ViewTableName, "ThroughputComponentId", Global.System.Data.DbType.Int32, value, arithOperator,
                       "Throughput Component " & arithOperator & " " & Convert.ToString(value), "ThroughputComponentId")
             End Set
         End Property
@@ -190,7 +190,7 @@ Partial Public Class ReportDataFactory
                 Return result
             End Get
             Set(ByVal values As List(Of Object))
-                SetFilter(ViewTableName, "ThroughputComponentId", Data.DbType.Int32, values, "=")
+                SetFilter(ViewTableName, "ThroughputComponentId", Global.System.Data.DbType.Int32, values, "=")
             End Set
         End Property
         ''' <summary>
@@ -206,10 +206,10 @@ Partial Public Class ReportDataFactory
             Else
                 filterText = String.Empty
             End If
-            SetFilter(ViewTableName, "ThroughputComponentId", Data.DbType.Int32, values, "=", filterText, "ThroughputComponentId")
+            SetFilter(ViewTableName, "ThroughputComponentId", Global.System.Data.DbType.Int32, values, "=", filterText, "ThroughputComponentId")
         End Sub
         Public Sub SetPackrunChargeTypeId(ByVal value As Integer, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "PackrunChargeTypeId", Data.DbType.Int32, value, arithOperator,
+            SetFilter(ViewTableName, "PackrunChargeTypeId", Global.System.Data.DbType.Int32, value, arithOperator,
                       "Packrun Charge Type" & arithOperator & " " & description, "PackrunChargeTypeId")
         End Sub
         Public Property PackrunChargeTypeId(Optional arithOperator As String = "=") As Integer
@@ -217,7 +217,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(Of Integer)(ViewTableName, "PackrunChargeTypeId", 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(ViewTableName, "PackrunChargeTypeId", Data.DbType.Int32, value, arithOperator,
+                SetFilter(ViewTableName, "PackrunChargeTypeId", Global.System.Data.DbType.Int32, value, arithOperator,
                       "Packrun Charge Type " & arithOperator & " " & Convert.ToString(value), "PackrunChargeTypeId")
             End Set
         End Property
@@ -245,7 +245,7 @@ Partial Public Class ReportDataFactory
                 Return result
             End Get
             Set(ByVal values As List(Of Object))
-                SetFilter(ViewTableName, "PackrunChargeTypeId", Data.DbType.Int32, values, "=")
+                SetFilter(ViewTableName, "PackrunChargeTypeId", Global.System.Data.DbType.Int32, values, "=")
             End Set
         End Property
         Public Sub SetPackrunChargeTypeIds(ByVal values As List(Of Object), ByVal codes As List(Of Object))
@@ -258,10 +258,10 @@ Partial Public Class ReportDataFactory
             Else
                 filterText = String.Empty
             End If
-            SetFilter(ViewTableName, "PackrunChargeTypeId", Data.DbType.Int32, values, "=", filterText, "PackrunChargeTypeId")
+            SetFilter(ViewTableName, "PackrunChargeTypeId", Global.System.Data.DbType.Int32, values, "=", filterText, "PackrunChargeTypeId")
         End Sub
         Public Sub SetProductId(ByVal value As Integer, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "ProductId", Data.DbType.Int32, value, arithOperator,
+            SetFilter(ViewTableName, "ProductId", Global.System.Data.DbType.Int32, value, arithOperator,
                       "Product" & arithOperator & " " & description, "ProductId")
         End Sub
         Public Property ProductId(Optional arithOperator As String = "=") As Integer
@@ -269,7 +269,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(Of Integer)(ViewTableName, "ProductId", 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(ViewTableName, "ProductId", Data.DbType.Int32, value, arithOperator,
+                SetFilter(ViewTableName, "ProductId", Global.System.Data.DbType.Int32, value, arithOperator,
                       "Product " & arithOperator & " " & Convert.ToString(value), "ProductId")
             End Set
         End Property
@@ -297,7 +297,7 @@ Partial Public Class ReportDataFactory
                 Return result
             End Get
             Set(ByVal values As List(Of Object))
-                SetFilter(ViewTableName, "ProductId", Data.DbType.Int32, values, "=")
+                SetFilter(ViewTableName, "ProductId", Global.System.Data.DbType.Int32, values, "=")
             End Set
         End Property
         Public Sub SetProductIds(ByVal values As List(Of Object), ByVal codes As List(Of Object))
@@ -310,10 +310,10 @@ Partial Public Class ReportDataFactory
             Else
                 filterText = String.Empty
             End If
-            SetFilter(ViewTableName, "ProductId", Data.DbType.Int32, values, "=", filterText, "ProductId")
+            SetFilter(ViewTableName, "ProductId", Global.System.Data.DbType.Int32, values, "=", filterText, "ProductId")
         End Sub
         Public Sub SetProduceId(ByVal value As Integer, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "ProduceId", Data.DbType.Int32, value, arithOperator,
+            SetFilter(ViewTableName, "ProduceId", Global.System.Data.DbType.Int32, value, arithOperator,
                       "Produce" & arithOperator & " " & description, "ProduceId")
         End Sub
         Public Property ProduceId(Optional arithOperator As String = "=") As Integer
@@ -321,7 +321,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(Of Integer)(ViewTableName, "ProduceId", 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(ViewTableName, "ProduceId", Data.DbType.Int32, value, arithOperator,
+                SetFilter(ViewTableName, "ProduceId", Global.System.Data.DbType.Int32, value, arithOperator,
                       "Produce " & arithOperator & " " & Convert.ToString(value), "ProduceId")
             End Set
         End Property
@@ -349,7 +349,7 @@ Partial Public Class ReportDataFactory
                 Return result
             End Get
             Set(ByVal values As List(Of Object))
-                SetFilter(ViewTableName, "ProduceId", Data.DbType.Int32, values, "=")
+                SetFilter(ViewTableName, "ProduceId", Global.System.Data.DbType.Int32, values, "=")
             End Set
         End Property
         Public Sub SetProduceIds(ByVal values As List(Of Object), ByVal codes As List(Of Object))
@@ -362,10 +362,10 @@ Partial Public Class ReportDataFactory
             Else
                 filterText = String.Empty
             End If
-            SetFilter(ViewTableName, "ProduceId", Data.DbType.Int32, values, "=", filterText, "ProduceId")
+            SetFilter(ViewTableName, "ProduceId", Global.System.Data.DbType.Int32, values, "=", filterText, "ProduceId")
         End Sub
         Public Sub SetVarietyId(ByVal value As Integer, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "VarietyId", Data.DbType.Int32, value, arithOperator,
+            SetFilter(ViewTableName, "VarietyId", Global.System.Data.DbType.Int32, value, arithOperator,
                       "Variety" & arithOperator & " " & description, "VarietyId")
         End Sub
         Public Property VarietyId(Optional arithOperator As String = "=") As Integer
@@ -373,7 +373,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(Of Integer)(ViewTableName, "VarietyId", 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(ViewTableName, "VarietyId", Data.DbType.Int32, value, arithOperator,
+                SetFilter(ViewTableName, "VarietyId", Global.System.Data.DbType.Int32, value, arithOperator,
                       "Variety " & arithOperator & " " & Convert.ToString(value), "VarietyId")
             End Set
         End Property
@@ -401,7 +401,7 @@ Partial Public Class ReportDataFactory
                 Return result
             End Get
             Set(ByVal values As List(Of Object))
-                SetFilter(ViewTableName, "VarietyId", Data.DbType.Int32, values, "=")
+                SetFilter(ViewTableName, "VarietyId", Global.System.Data.DbType.Int32, values, "=")
             End Set
         End Property
         Public Sub SetVarietyIds(ByVal values As List(Of Object), ByVal codes As List(Of Object))
@@ -414,10 +414,10 @@ Partial Public Class ReportDataFactory
             Else
                 filterText = String.Empty
             End If
-            SetFilter(ViewTableName, "VarietyId", Data.DbType.Int32, values, "=", filterText, "VarietyId")
+            SetFilter(ViewTableName, "VarietyId", Global.System.Data.DbType.Int32, values, "=", filterText, "VarietyId")
         End Sub
         Public Sub SetGradeId(ByVal value As Integer, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "GradeId", Data.DbType.Int32, value, arithOperator,
+            SetFilter(ViewTableName, "GradeId", Global.System.Data.DbType.Int32, value, arithOperator,
                       "Grade" & arithOperator & " " & description, "GradeId")
         End Sub
         Public Property GradeId(Optional arithOperator As String = "=") As Integer
@@ -425,7 +425,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(Of Integer)(ViewTableName, "GradeId", 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(ViewTableName, "GradeId", Data.DbType.Int32, value, arithOperator,
+                SetFilter(ViewTableName, "GradeId", Global.System.Data.DbType.Int32, value, arithOperator,
                       "Grade " & arithOperator & " " & Convert.ToString(value), "GradeId")
             End Set
         End Property
@@ -453,7 +453,7 @@ Partial Public Class ReportDataFactory
                 Return result
             End Get
             Set(ByVal values As List(Of Object))
-                SetFilter(ViewTableName, "GradeId", Data.DbType.Int32, values, "=")
+                SetFilter(ViewTableName, "GradeId", Global.System.Data.DbType.Int32, values, "=")
             End Set
         End Property
         Public Sub SetGradeIds(ByVal values As List(Of Object), ByVal codes As List(Of Object))
@@ -466,10 +466,10 @@ Partial Public Class ReportDataFactory
             Else
                 filterText = String.Empty
             End If
-            SetFilter(ViewTableName, "GradeId", Data.DbType.Int32, values, "=", filterText, "GradeId")
+            SetFilter(ViewTableName, "GradeId", Global.System.Data.DbType.Int32, values, "=", filterText, "GradeId")
         End Sub
         Public Sub SetFacilityId(ByVal value As Integer, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "FacilityId", Data.DbType.Int32, value, arithOperator,
+            SetFilter(ViewTableName, "FacilityId", Global.System.Data.DbType.Int32, value, arithOperator,
                       "Facility" & arithOperator & " " & description, "FacilityId")
         End Sub
         Public Property FacilityId(Optional arithOperator As String = "=") As Integer
@@ -477,7 +477,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(Of Integer)(ViewTableName, "FacilityId", 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(ViewTableName, "FacilityId", Data.DbType.Int32, value, arithOperator,
+                SetFilter(ViewTableName, "FacilityId", Global.System.Data.DbType.Int32, value, arithOperator,
                       "Facility " & arithOperator & " " & Convert.ToString(value), "FacilityId")
             End Set
         End Property
@@ -499,7 +499,7 @@ Partial Public Class ReportDataFactory
                 Return result
             End Get
             Set(ByVal values As List(Of Object))
-                SetFilter(ViewTableName, "FacilityId", Data.DbType.Int32, values, "=")
+                SetFilter(ViewTableName, "FacilityId", Global.System.Data.DbType.Int32, values, "=")
             End Set
         End Property
         Public Sub SetFacilityIds(ByVal values As List(Of Object), ByVal codes As List(Of Object))
@@ -512,10 +512,10 @@ Partial Public Class ReportDataFactory
             Else
                 filterText = String.Empty
             End If
-            SetFilter(ViewTableName, "FacilityId", Data.DbType.Int32, values, "=", filterText, "FacilityId")
+            SetFilter(ViewTableName, "FacilityId", Global.System.Data.DbType.Int32, values, "=", filterText, "FacilityId")
         End Sub
         Public Sub SetPackrunCode(ByVal value As String, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "PackrunCode", Data.DbType.String, value, arithOperator,
+            SetFilter(ViewTableName, "PackrunCode", Global.System.Data.DbType.String, value, arithOperator,
                       "Packrun Code" & arithOperator & " " & description, "PackrunCode")
         End Sub
         ''' <summary>
@@ -527,13 +527,13 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(Of String)(ViewTableName, "PackrunCode", String.Empty)
             End Get
             Set(ByVal value As String)
-                SetFilter(ViewTableName, "PackrunCode", Data.DbType.String, value, arithOperator,
+                SetFilter(ViewTableName, "PackrunCode", Global.System.Data.DbType.String, value, arithOperator,
                       "Packrun Code " & arithOperator & " " & Convert.ToString(value), "PackrunCode")
             End Set
         End Property
 
         Public Sub SetStartDateTime(ByVal value As Date, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "StartDateTime", Data.DbType.DateTime, value, arithOperator,
+            SetFilter(ViewTableName, "StartDateTime", Global.System.Data.DbType.DateTime, value, arithOperator,
                       "Start Date Time" & arithOperator & " " & description, "StartDateTime")
         End Sub
         ''' <summary>
@@ -547,7 +547,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(Of Date)(ViewTableName, "StartDateTime", Date.MinValue)
             End Get
             Set(ByVal value As Date)
-                SetFilter(ViewTableName, "StartDateTime", Data.DbType.DateTime, value, arithOperator,
+                SetFilter(ViewTableName, "StartDateTime", Global.System.Data.DbType.DateTime, value, arithOperator,
                       "Start Date Time " & arithOperator & " " & Convert.ToString(value), "StartDateTime")
             End Set
         End Property
@@ -570,7 +570,7 @@ Partial Public Class ReportDataFactory
                 Return dynamicFilter.DynamicParameterTypeID
             End Get
             Set(ByVal value As String)
-                SetDynamicFilter(ViewTableName, "StartDateTime", Data.DbType.DateTime, value, "StartDateTime")
+                SetDynamicFilter(ViewTableName, "StartDateTime", Global.System.Data.DbType.DateTime, value, "StartDateTime")
             End Set
         End Property
         ''' <summary>
@@ -590,7 +590,7 @@ Partial Public Class ReportDataFactory
             Set(ByVal value As Date)
                 ' ">=" is applied to the full value, so a time later than midnight leaves out
                 ' earlier starts on that same day even though the text shows only the date.
-                SetFilter(ViewTableName, "StartDateTime", Data.DbType.DateTime, value, ">=", "Start Date Time >= " & value.ToShortDateString, GetFromParameterName("StartDateTime"))
+                SetFilter(ViewTableName, "StartDateTime", Global.System.Data.DbType.DateTime, value, ">=", "Start Date Time >= " & value.ToShortDateString, GetFromParameterName("StartDateTime"))
             End Set
         End Property
         Public Property ToStartDateTime As Date
@@ -602,7 +602,7 @@ Partial Public Class ReportDataFactory
             Set(ByVal value As Date)
                 ' "<=" is applied to the full value, so a bound at midnight leaves out runs that
                 ' start later that same day, even though the text shows that day.
-                SetFilter(ViewTableName, "StartDateTime", Data.DbType.DateTime, value, "<=", "Start Date Time <= " & value.ToShortDateString, GetToParameterName("StartDateTime"))
+                SetFilter(ViewTableName, "StartDateTime", Global.System.Data.DbType.DateTime, value, "<=", "Start Date Time <= " & value.ToShortDateString, GetToParameterName("StartDateTime"))
             End Set
         End Property
 
@@ -611,7 +611,7 @@ Partial Public Class ReportDataFactory
         ''' key, both filters can be set at once.
         ''' </summary>
         Public Sub SetPackrunChargeTypeDescription(ByVal value As String, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "PackrunChargeTypeDescription", Data.DbType.String, value, arithOperator,
+            SetFilter(ViewTableName, "PackrunChargeTypeDescription", Global.System.Data.DbType.String, value, arithOperator,
                       "Packrun Charge Type Description" & arithOperator & " " & description, "PackrunChargeTypeDescription")
         End Sub
 

@@ -185,7 +185,7 @@ Partial Public Class ReportDataFactory
     ''' The UseOrderProducts setting picks between two grouped queries with different columns. Only
     ''' the order products query carries pallet spaces per despatch.
     ''' </summary>
-    Public Shared Function GetHaulageReportDataSource(ByVal sysArgs As ISystemArguments, ByVal transaction As DbTransaction, ByVal args As HaulageReportCriteriaArguments) As DataTable
+    Public Shared Overloads Function GetHaulageReportDataSource(ByVal sysArgs As ISystemArguments, ByVal transaction As DbTransaction, ByVal args As HaulageReportCriteriaArguments) As DataTable
 
         Dim sql = String.Empty
         Dim sqlClause = String.Empty
@@ -297,7 +297,7 @@ Partial Public Class ReportDataFactory
 #End Region
 
 #Region "PaymentPoolExcludedProduct"
-    Public Shared Function GetPaymentPoolExcludedProductReportDataSource(ByVal sysArgs As ISystemArguments, ByVal transaction As DbTransaction, ByVal args As PaymentPoolExcludedProductReportCriteriaArguments) As DataTable
+    Public Shared Overloads Function GetPaymentPoolExcludedProductReportDataSource(ByVal sysArgs As ISystemArguments, ByVal transaction As DbTransaction, ByVal args As PaymentPoolExcludedProductReportCriteriaArguments) As DataTable
 
         Dim ppDataFactory As New PaymentPoolDataFactory(sysArgs)
 
@@ -390,7 +390,7 @@ Partial Public Class ReportDataFactory
     ''' Reads service invoice lines under display-friendly column aliases. Currency columns are
     ''' added when forex is in use.
     ''' </summary>
-    Public Shared Function GetServiceInvoiceSummaryReportDataSource(ByVal sysArgs As ISystemArguments, ByVal transaction As DbTransaction, ByVal args As ServiceInvoiceSummaryReportCriteriaArguments) As DataTable
+    Public Shared Overloads Function GetServiceInvoiceSummaryReportDataSource(ByVal sysArgs As ISystemArguments, ByVal transaction As DbTransaction, ByVal args As ServiceInvoiceSummaryReportCriteriaArguments) As DataTable
 
         Dim defaultCurrencyCode As String = ""
         Dim useForex As Boolean = Registry.AppReg(sysArgs).UseForex
@@ -459,7 +459,7 @@ Partial Public Class ReportDataFactory
     ''' Returns packaging transactions, newest first, each with its material's suppliers as one text
     ''' column.
     ''' </summary>
-    Public Shared Function GetPackagingTransactionReportDataSource(ByVal sysArgs As ISystemArguments, ByVal transaction As DbTransaction, ByVal args As PackagingTransactionReportCriteriaArguments) As DataTable
+    Public Shared Overloads Function GetPackagingTransactionReportDataSource(ByVal sysArgs As ISystemArguments, ByVal transaction As DbTransaction, ByVal args As PackagingTransactionReportCriteriaArguments) As DataTable
 
         ' FOR XML PATH('') joins the suppliers, each prefixed with ", ". SUBSTRING then drops the
         ' first character, so ", A, B" becomes " A, B". The list is capped at 200000 characters,

@@ -15,14 +15,6 @@ Partial Public Class ReportDataFactory
 #End Region 'Constants
 
 
-    Public WriteOnly Property PlantingStatusDescription(Optional ByVal arithOperator As String = "=") As String
-      Set(value As String)
-        ' This property has no getter. The header text is built from the operator and the value,
-        ' e.g. "Planting Status Description = Active".
-        SetFilter(ViewTableName, "PlantingStatusDescription", DbType.String, value, arithOperator, "Planting Status Description " & arithOperator & " " & Convert.ToString(value), "PlantingStatusDescription")
-      End Set
-    End Property
-
 
     Public Sub SetPlantingTableId(ByVal value As Integer, ByVal description As String, Optional ByVal arithOperator As String = "=")
       ' This takes a caller-supplied description, such as a table code, so the header shows that
@@ -607,13 +599,17 @@ Partial Public Class ReportDataFactory
     End Sub
 
     ''' <summary>
-    ''' This property is read-only, so the harvest date filter can only be set through
-    ''' SetHarvestDate, which needs a header description. It returns Date.MinValue when unset.
+    ''' SetHarvestDate also sets the harvest date filter, with a header description. It returns
+    ''' Date.MinValue when unset.
     ''' </summary>
-    Public ReadOnly Property HarvestDate(Optional ByVal arithOperator As String = "=") As Date
+    Public Property HarvestDate(Optional ByVal arithOperator As String = "=") As Date
       Get
         Return GetFilterValue(Of Date)(ViewTableName, "HarvestDate", Date.MinValue)
       End Get
+      Set(ByVal value As Date)
+        SetFilter(ViewTableName, "HarvestDate", DbType.DateTime, value, arithOperator, _
+                      "Harvest Date " & arithOperator & " " & Convert.ToString(value), "HarvestDate")
+      End Set
     End Property
 
 #End Region

@@ -14,20 +14,6 @@ Partial Public Class ReportDataFactory
     Inherits Torvovia.Core.FilterArguments
 
     ''' <summary>
-    ''' The single date, the from bound and the to bound all filter the HarvestDate column. The
-    ''' single date is stored under the parameter name "HarvestDate", while the bounds use the
-    ''' names from GetFromParameterName and GetToParameterName. Its description uses
-    ''' Convert.ToString, so it shows the time in the current culture, whereas the range
-    ''' descriptions show only the short date.
-    ''' </summary>
-    Public WriteOnly Property HarvestDate(Optional ByVal arithOperator As String = "=") As Date
-      Set(ByVal value As Date)
-        SetFilter(ViewTableName, "HarvestDate", DbType.DateTime, value, arithOperator, _
-                      "Harvest Date " & arithOperator & " " & Convert.ToString(value), "HarvestDate")
-      End Set
-    End Property
-
-    ''' <summary>
     ''' This is true when the harvest date has a dynamic parameter instead of a fixed date.
     ''' </summary>
     Public Function HasDynamicHarvestDate() As Boolean

@@ -22,15 +22,6 @@ Partial Public Class ReportDataFactory
 
         '**********************************************************************************************************************************************************************************************
 
-        Public WriteOnly Property PlantsWasted(Optional ByVal arithOperator As String = "=") As Integer
-            Set(ByVal value As Integer)
-                ' Write-only, so a wasted-plants filter can be set but never read back through
-                ' this class. The description uses the raw number, e.g. value 10 with ">"
-                ' gives "Plants Wasted > 10".
-                Me.SetFilter(ViewTableName, "PlantsWasted", DbType.Int32, value, arithOperator, "Plants Wasted " & arithOperator & " " & Convert.ToString(value), "PlantsWasted")
-            End Set
-        End Property
-
         ''' <summary>
         ''' Use this form when the report header should show caller-supplied text instead of the
         ''' number. The text follows the operator with no space before the operator, e.g. (5,

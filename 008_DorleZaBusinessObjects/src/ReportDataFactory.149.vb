@@ -623,17 +623,6 @@ Partial Public Class ReportDataFactory
             Me.SetFilter(ViewTableName, "AlratraSeason", System.Data.DbType.AnsiString, value, arithOperator, "Alratra Season" & arithOperator & " " & description, "AlratraSeason")
         End Sub
 
-        ''' <summary>
-        ''' This property is read-only. The filter can be set only through SetAlratraSeason, which needs
-        ''' a description. The getter does not use the operator argument, and it returns
-        ''' String.Empty when unset.
-        ''' </summary>
-        Public ReadOnly Property AlratraSeason(Optional arithOperator As String = "=") As String
-            Get
-                Return Me.GetFilterValue(Of String)(ViewTableName, "AlratraSeason", String.Empty)
-            End Get
-        End Property
-
     End Class
 
 

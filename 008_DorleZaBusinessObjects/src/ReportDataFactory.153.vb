@@ -609,23 +609,12 @@ Partial Class ReportDataFactory
         End Sub
 
         ''' <summary>
-        ''' This is the only way to store a packrun supplier module filter, because the matching
-        ''' property below is read-only.
+        ''' Stores a packrun supplier module filter with a description.
         ''' </summary>
         Public Sub SetPackrunSupplierModuleId(value As Integer, description As String, Optional arithOperator As String = "=")
             Dim fieldHeading As String = "Packrun Supplier Module"
             SetFilter(ViewTableName, "PackrunSupplierModuleId", DbType.Int32, value, arithOperator, fieldHeading & arithOperator & " " & description, "PackrunSupplierModuleId")
         End Sub
-
-        ''' <summary>
-        ''' Read-only: the value is stored through SetPackrunSupplierModuleId, and the operator
-        ''' argument is not used when reading.
-        ''' </summary>
-        Public ReadOnly Property PackrunSupplierModuleId(Optional arithOperator As String = "=") As Integer
-            Get
-                Return GetFilterValue(Of Integer)(ViewTableName, "PackrunSupplierModuleId", 0)
-            End Get
-        End Property
 
 #End Region
 

@@ -127,7 +127,7 @@ Partial Public Class ReportDataFactory
             Set(value As List(Of Object))
                 ' This route passes no description text. SetVarietyIds passes text built from
                 ' the variety codes.
-                SetFilter(ViewTableName, FieldNames.VarietyId, Data.DbType.Int32, value, "=")
+                SetFilter(ViewTableName, FieldNames.VarietyId, Global.System.Data.DbType.Int32, value, "=")
             End Set
         End Property
         ''' <summary>
@@ -150,7 +150,7 @@ Partial Public Class ReportDataFactory
                 description = String.Empty
             End If
 
-            SetFilter(ViewTableName, FieldNames.VarietyId, Data.DbType.Int32, values, "=", description, FieldNames.VarietyId)
+            SetFilter(ViewTableName, FieldNames.VarietyId, Global.System.Data.DbType.Int32, values, "=", description, FieldNames.VarietyId)
         End Sub
 
     End Class
@@ -186,7 +186,7 @@ Partial Public Class ReportDataFactory
         ''' so SetId(5, "Main") gives "ID= Main".
         ''' </summary>
         Public Sub SetId(value As Int32, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "ID", Data.DbType.Int32, value, arithOperator,
+            SetFilter(ViewTableName, "ID", Global.System.Data.DbType.Int32, value, arithOperator,
                       "ID" & arithOperator & " " & description, "ID")
         End Sub
 
@@ -206,12 +206,12 @@ Partial Public Class ReportDataFactory
             Set(value As Int32)
                 ' Writing with an operator argument, as in Id(">=") = 10, sets both the value
                 ' and the operator. Without one the operator is "=".
-                SetFilter(ViewTableName, "ID", Data.DbType.Int32, value, arithOperator,
+                SetFilter(ViewTableName, "ID", Global.System.Data.DbType.Int32, value, arithOperator,
                           "ID " & arithOperator & " " & Convert.ToString(value), "ID")
             End Set
         End Property
         Public Sub SetSupplierId(value As Int32, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "SupplierId", Data.DbType.Int32, value, arithOperator,
+            SetFilter(ViewTableName, "SupplierId", Global.System.Data.DbType.Int32, value, arithOperator,
                       "Supplier" & arithOperator & " " & description, "SupplierId")
         End Sub
 
@@ -226,7 +226,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "SupplierId", 0)
             End Get
             Set(value As Int32)
-                SetFilter(ViewTableName, "SupplierId", Data.DbType.Int32, value, arithOperator,
+                SetFilter(ViewTableName, "SupplierId", Global.System.Data.DbType.Int32, value, arithOperator,
                           "Supplier " & arithOperator & " " & Convert.ToString(value), "SupplierId")
             End Set
         End Property
@@ -262,7 +262,7 @@ Partial Public Class ReportDataFactory
             Set(value As List(Of Object))
                 ' No description text is passed here. SetSupplierIds supplies one built from
                 ' codes.
-                SetFilter(ViewTableName, "SupplierId", Data.DbType.Int32, value, "=")
+                SetFilter(ViewTableName, "SupplierId", Global.System.Data.DbType.Int32, value, "=")
             End Set
         End Property
         ''' <summary>
@@ -280,14 +280,14 @@ Partial Public Class ReportDataFactory
                 description = String.Empty
             End If
 
-            SetFilter(ViewTableName, "SupplierId", Data.DbType.Int32, values, "=", description, "SupplierId")
+            SetFilter(ViewTableName, "SupplierId", Global.System.Data.DbType.Int32, values, "=", description, "SupplierId")
         End Sub
         ''' <summary>
         ''' Codes and descriptions are sent as DbType.AnsiString, the non-Unicode string type,
         ''' while the ID fields use Int32.
         ''' </summary>
         Public Sub SetSupplierCode(value As String, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "SupplierCode", Data.DbType.AnsiString, value, arithOperator,
+            SetFilter(ViewTableName, "SupplierCode", Global.System.Data.DbType.AnsiString, value, arithOperator,
                       "Supplier Code" & arithOperator & " " & description, "SupplierCode")
         End Sub
 
@@ -298,12 +298,12 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "SupplierCode", String.Empty)
             End Get
             Set(value As String)
-                SetFilter(ViewTableName, "SupplierCode", Data.DbType.AnsiString, value, arithOperator,
+                SetFilter(ViewTableName, "SupplierCode", Global.System.Data.DbType.AnsiString, value, arithOperator,
                           "Supplier Code " & arithOperator & " " & Convert.ToString(value), "SupplierCode")
             End Set
         End Property
         Public Sub SetSupplierDescription(value As String, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "SupplierDescription", Data.DbType.AnsiString, value, arithOperator,
+            SetFilter(ViewTableName, "SupplierDescription", Global.System.Data.DbType.AnsiString, value, arithOperator,
                       "Supplier Description" & arithOperator & " " & description, "SupplierDescription")
         End Sub
 
@@ -313,7 +313,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "SupplierDescription", String.Empty)
             End Get
             Set(value As String)
-                SetFilter(ViewTableName, "SupplierDescription", Data.DbType.AnsiString, value, arithOperator,
+                SetFilter(ViewTableName, "SupplierDescription", Global.System.Data.DbType.AnsiString, value, arithOperator,
                           "Supplier Description " & arithOperator & " " & Convert.ToString(value), "SupplierDescription")
             End Set
         End Property
@@ -321,7 +321,7 @@ Partial Public Class ReportDataFactory
         ''' PaymentNote has only the scalar forms, with no list property or list setter.
         ''' </summary>
         Public Sub SetPaymentNote(value As String, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "PaymentNote", Data.DbType.AnsiString, value, arithOperator,
+            SetFilter(ViewTableName, "PaymentNote", Global.System.Data.DbType.AnsiString, value, arithOperator,
                       "Payment Note" & arithOperator & " " & description, "PaymentNote")
         End Sub
 
@@ -331,7 +331,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "PaymentNote", String.Empty)
             End Get
             Set(value As String)
-                SetFilter(ViewTableName, "PaymentNote", Data.DbType.AnsiString, value, arithOperator,
+                SetFilter(ViewTableName, "PaymentNote", Global.System.Data.DbType.AnsiString, value, arithOperator,
                           "Payment Note " & arithOperator & " " & Convert.ToString(value), "PaymentNote")
             End Set
         End Property
@@ -340,7 +340,7 @@ Partial Public Class ReportDataFactory
         ''' "SupplierModuleId", so they act on one criterion.
         ''' </summary>
         Public Sub SetSupplierModuleId(value As Int32, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "SupplierModuleId", Data.DbType.Int32, value, arithOperator,
+            SetFilter(ViewTableName, "SupplierModuleId", Global.System.Data.DbType.Int32, value, arithOperator,
                       "Supplier Module" & arithOperator & " " & description, "SupplierModuleId")
         End Sub
 
@@ -350,7 +350,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "SupplierModuleId", 0)
             End Get
             Set(value As Int32)
-                SetFilter(ViewTableName, "SupplierModuleId", Data.DbType.Int32, value, arithOperator,
+                SetFilter(ViewTableName, "SupplierModuleId", Global.System.Data.DbType.Int32, value, arithOperator,
                           "Supplier Module " & arithOperator & " " & Convert.ToString(value), "SupplierModuleId")
             End Set
         End Property
@@ -382,7 +382,7 @@ Partial Public Class ReportDataFactory
                 End If
             End Get
             Set(value As List(Of Object))
-                SetFilter(ViewTableName, "SupplierModuleId", Data.DbType.Int32, value, "=")
+                SetFilter(ViewTableName, "SupplierModuleId", Global.System.Data.DbType.Int32, value, "=")
             End Set
         End Property
         ''' <summary>
@@ -400,10 +400,10 @@ Partial Public Class ReportDataFactory
                 description = String.Empty
             End If
 
-            SetFilter(ViewTableName, "SupplierModuleId", Data.DbType.Int32, values, "=", description, "SupplierModuleId")
+            SetFilter(ViewTableName, "SupplierModuleId", Global.System.Data.DbType.Int32, values, "=", description, "SupplierModuleId")
         End Sub
         Public Sub SetSupplierModuleCode(value As String, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "SupplierModuleCode", Data.DbType.AnsiString, value, arithOperator,
+            SetFilter(ViewTableName, "SupplierModuleCode", Global.System.Data.DbType.AnsiString, value, arithOperator,
                       "Supplier Module Code" & arithOperator & " " & description, "SupplierModuleCode")
         End Sub
 
@@ -413,12 +413,12 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "SupplierModuleCode", String.Empty)
             End Get
             Set(value As String)
-                SetFilter(ViewTableName, "SupplierModuleCode", Data.DbType.AnsiString, value, arithOperator,
+                SetFilter(ViewTableName, "SupplierModuleCode", Global.System.Data.DbType.AnsiString, value, arithOperator,
                           "Supplier Module Code " & arithOperator & " " & Convert.ToString(value), "SupplierModuleCode")
             End Set
         End Property
         Public Sub SetSupplierModuleDescription(value As String, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "SupplierModuleDescription", Data.DbType.AnsiString, value, arithOperator,
+            SetFilter(ViewTableName, "SupplierModuleDescription", Global.System.Data.DbType.AnsiString, value, arithOperator,
                       "Supplier Module Description" & arithOperator & " " & description, "SupplierModuleDescription")
         End Sub
 
@@ -428,7 +428,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "SupplierModuleDescription", String.Empty)
             End Get
             Set(value As String)
-                SetFilter(ViewTableName, "SupplierModuleDescription", Data.DbType.AnsiString, value, arithOperator,
+                SetFilter(ViewTableName, "SupplierModuleDescription", Global.System.Data.DbType.AnsiString, value, arithOperator,
                           "Supplier Module Description " & arithOperator & " " & Convert.ToString(value), "SupplierModuleDescription")
             End Set
         End Property
@@ -436,7 +436,7 @@ Partial Public Class ReportDataFactory
         ''' PlantingId, PlantingIds and SetPlantingIds share the key "PlantingId".
         ''' </summary>
         Public Sub SetPlantingId(value As Int32, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "PlantingId", Data.DbType.Int32, value, arithOperator,
+            SetFilter(ViewTableName, "PlantingId", Global.System.Data.DbType.Int32, value, arithOperator,
                       "Planting" & arithOperator & " " & description, "PlantingId")
         End Sub
 
@@ -446,7 +446,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "PlantingId", 0)
             End Get
             Set(value As Int32)
-                SetFilter(ViewTableName, "PlantingId", Data.DbType.Int32, value, arithOperator,
+                SetFilter(ViewTableName, "PlantingId", Global.System.Data.DbType.Int32, value, arithOperator,
                           "Planting " & arithOperator & " " & Convert.ToString(value), "PlantingId")
             End Set
         End Property
@@ -477,7 +477,7 @@ Partial Public Class ReportDataFactory
                 End If
             End Get
             Set(value As List(Of Object))
-                SetFilter(ViewTableName, "PlantingId", Data.DbType.Int32, value, "=")
+                SetFilter(ViewTableName, "PlantingId", Global.System.Data.DbType.Int32, value, "=")
             End Set
         End Property
         ''' <summary>
@@ -495,10 +495,10 @@ Partial Public Class ReportDataFactory
                 description = String.Empty
             End If
 
-            SetFilter(ViewTableName, "PlantingId", Data.DbType.Int32, values, "=", description, "PlantingId")
+            SetFilter(ViewTableName, "PlantingId", Global.System.Data.DbType.Int32, values, "=", description, "PlantingId")
         End Sub
         Public Sub SetPlantingCode(value As String, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "PlantingCode", Data.DbType.AnsiString, value, arithOperator,
+            SetFilter(ViewTableName, "PlantingCode", Global.System.Data.DbType.AnsiString, value, arithOperator,
                       "Planting Code" & arithOperator & " " & description, "PlantingCode")
         End Sub
 
@@ -508,7 +508,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "PlantingCode", String.Empty)
             End Get
             Set(value As String)
-                SetFilter(ViewTableName, "PlantingCode", Data.DbType.AnsiString, value, arithOperator,
+                SetFilter(ViewTableName, "PlantingCode", Global.System.Data.DbType.AnsiString, value, arithOperator,
                           "Planting Code " & arithOperator & " " & Convert.ToString(value), "PlantingCode")
             End Set
         End Property
@@ -516,7 +516,7 @@ Partial Public Class ReportDataFactory
         ''' ProduceId, ProduceIds and SetProduceIds share the key "ProduceId".
         ''' </summary>
         Public Sub SetProduceId(value As Int32, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "ProduceId", Data.DbType.Int32, value, arithOperator,
+            SetFilter(ViewTableName, "ProduceId", Global.System.Data.DbType.Int32, value, arithOperator,
                       "Produce" & arithOperator & " " & description, "ProduceId")
         End Sub
 
@@ -526,7 +526,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "ProduceId", 0)
             End Get
             Set(value As Int32)
-                SetFilter(ViewTableName, "ProduceId", Data.DbType.Int32, value, arithOperator,
+                SetFilter(ViewTableName, "ProduceId", Global.System.Data.DbType.Int32, value, arithOperator,
                           "Produce " & arithOperator & " " & Convert.ToString(value), "ProduceId")
             End Set
         End Property
@@ -558,7 +558,7 @@ Partial Public Class ReportDataFactory
                 End If
             End Get
             Set(value As List(Of Object))
-                SetFilter(ViewTableName, "ProduceId", Data.DbType.Int32, value, "=")
+                SetFilter(ViewTableName, "ProduceId", Global.System.Data.DbType.Int32, value, "=")
             End Set
         End Property
         ''' <summary>
@@ -576,10 +576,10 @@ Partial Public Class ReportDataFactory
                 description = String.Empty
             End If
 
-            SetFilter(ViewTableName, "ProduceId", Data.DbType.Int32, values, "=", description, "ProduceId")
+            SetFilter(ViewTableName, "ProduceId", Global.System.Data.DbType.Int32, values, "=", description, "ProduceId")
         End Sub
         Public Sub SetProduceCode(value As String, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "ProduceCode", Data.DbType.AnsiString, value, arithOperator,
+            SetFilter(ViewTableName, "ProduceCode", Global.System.Data.DbType.AnsiString, value, arithOperator,
                       "Produce Code" & arithOperator & " " & description, "ProduceCode")
         End Sub
 
@@ -589,12 +589,12 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "ProduceCode", String.Empty)
             End Get
             Set(value As String)
-                SetFilter(ViewTableName, "ProduceCode", Data.DbType.AnsiString, value, arithOperator,
+                SetFilter(ViewTableName, "ProduceCode", Global.System.Data.DbType.AnsiString, value, arithOperator,
                           "Produce Code " & arithOperator & " " & Convert.ToString(value), "ProduceCode")
             End Set
         End Property
         Public Sub SetProduceDescription(value As String, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "ProduceDescription", Data.DbType.AnsiString, value, arithOperator,
+            SetFilter(ViewTableName, "ProduceDescription", Global.System.Data.DbType.AnsiString, value, arithOperator,
                       "Produce Description" & arithOperator & " " & description, "ProduceDescription")
         End Sub
 
@@ -604,7 +604,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "ProduceDescription", String.Empty)
             End Get
             Set(value As String)
-                SetFilter(ViewTableName, "ProduceDescription", Data.DbType.AnsiString, value, arithOperator,
+                SetFilter(ViewTableName, "ProduceDescription", Global.System.Data.DbType.AnsiString, value, arithOperator,
                           "Produce Description " & arithOperator & " " & Convert.ToString(value), "ProduceDescription")
             End Set
         End Property
@@ -614,7 +614,7 @@ Partial Public Class ReportDataFactory
         ''' another view name.
         ''' </summary>
         Public Sub SetVarietyId(value As Int32, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "VarietyId", Data.DbType.Int32, value, arithOperator,
+            SetFilter(ViewTableName, "VarietyId", Global.System.Data.DbType.Int32, value, arithOperator,
                       "Variety" & arithOperator & " " & description, "VarietyId")
         End Sub
 
@@ -624,7 +624,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "VarietyId", 0)
             End Get
             Set(value As Int32)
-                SetFilter(ViewTableName, "VarietyId", Data.DbType.Int32, value, arithOperator,
+                SetFilter(ViewTableName, "VarietyId", Global.System.Data.DbType.Int32, value, arithOperator,
                           "Variety " & arithOperator & " " & Convert.ToString(value), "VarietyId")
             End Set
         End Property
@@ -658,7 +658,7 @@ Partial Public Class ReportDataFactory
                 End If
             End Get
             Set(value As List(Of Object))
-                SetFilter(ViewTableName, "VarietyId", Data.DbType.Int32, value, "=")
+                SetFilter(ViewTableName, "VarietyId", Global.System.Data.DbType.Int32, value, "=")
             End Set
         End Property
         ''' <summary>
@@ -675,10 +675,10 @@ Partial Public Class ReportDataFactory
                 description = String.Empty
             End If
 
-            SetFilter(ViewTableName, "VarietyId", Data.DbType.Int32, values, "=", description, "VarietyId")
+            SetFilter(ViewTableName, "VarietyId", Global.System.Data.DbType.Int32, values, "=", description, "VarietyId")
         End Sub
         Public Sub SetVarietyCode(value As String, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "VarietyCode", Data.DbType.AnsiString, value, arithOperator,
+            SetFilter(ViewTableName, "VarietyCode", Global.System.Data.DbType.AnsiString, value, arithOperator,
                       "Variety Code" & arithOperator & " " & description, "VarietyCode")
         End Sub
 
@@ -688,12 +688,12 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "VarietyCode", String.Empty)
             End Get
             Set(value As String)
-                SetFilter(ViewTableName, "VarietyCode", Data.DbType.AnsiString, value, arithOperator,
+                SetFilter(ViewTableName, "VarietyCode", Global.System.Data.DbType.AnsiString, value, arithOperator,
                           "Variety Code " & arithOperator & " " & Convert.ToString(value), "VarietyCode")
             End Set
         End Property
         Public Sub SetVarietyDescription(value As String, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "VarietyDescription", Data.DbType.AnsiString, value, arithOperator,
+            SetFilter(ViewTableName, "VarietyDescription", Global.System.Data.DbType.AnsiString, value, arithOperator,
                       "Variety Description" & arithOperator & " " & description, "VarietyDescription")
         End Sub
 
@@ -703,7 +703,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "VarietyDescription", String.Empty)
             End Get
             Set(value As String)
-                SetFilter(ViewTableName, "VarietyDescription", Data.DbType.AnsiString, value, arithOperator,
+                SetFilter(ViewTableName, "VarietyDescription", Global.System.Data.DbType.AnsiString, value, arithOperator,
                           "Variety Description " & arithOperator & " " & Convert.ToString(value), "VarietyDescription")
             End Set
         End Property
@@ -712,7 +712,7 @@ Partial Public Class ReportDataFactory
         ''' setter for it.
         ''' </summary>
         Public Sub SetSubVarietyId(value As Int32, description As String, Optional arithOperator As String = "=")
-            SetFilter(ViewTableName, "SubVarietyId", Data.DbType.Int32, value, arithOperator,
+            SetFilter(ViewTableName, "SubVarietyId", Global.System.Data.DbType.Int32, value, arithOperator,
                       "Sub Variety" & arithOperator & " " & description, "SubVarietyId")
         End Sub
 
@@ -722,7 +722,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(ViewTableName, "SubVarietyId", 0)
             End Get
             Set(value As Int32)
-                SetFilter(ViewTableName, "SubVarietyId", Data.DbType.Int32, value, arithOperator,
+                SetFilter(ViewTableName, "SubVarietyId", Global.System.Data.DbType.Int32, value, arithOperator,
                           "Sub Variety " & arithOperator & " " & Convert.ToString(value), "SubVarietyId")
             End Set
         End Property

@@ -14,18 +14,6 @@ Partial Public Class ReportDataFactory
 #Region " ProductVarietyCode filter property "
 
 		''' <summary>
-		''' Set-only, so this filter cannot be read back through this class. DbType.AnsiString
-		''' sends the value as a non-Unicode string parameter.
-		''' </summary>
-		Public WriteOnly Property ProductVarietyCode(Optional ByVal arithOperator As String = "=") As String
-			Set(ByVal value As String)
-				' Convert.ToString leaves a Nothing string as Nothing, and & treats it as "",
-				' so the header then ends with the operator.
-				SetFilter(ViewTableName, "ProductVarietyCode", DbType.AnsiString, value, arithOperator, "Product Variety Code " & arithOperator & " " & Convert.ToString(value), "ProductVarietyCode")
-			End Set
-		End Property
-
-		''' <summary>
 		''' The caller's description goes in the header instead of the value, so a code can show
 		''' as a readable name. No space is added before the operator: "=" and "Gala" give
 		''' "Product Variety Description= Gala", while the property setter puts a space on both

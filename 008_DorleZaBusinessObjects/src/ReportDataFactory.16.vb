@@ -41,7 +41,7 @@ Partial Public Class ReportDataFactory
 
     End Function
 
-    Public Shared Function GetTruckLoadsReportDataSource(sysArgs As ISystemArguments, transaction As DbTransaction, args As TruckLoadsReportCriteriaArguments) As DataTable
+    Public Shared Overloads Function GetTruckLoadsReportDataSource(sysArgs As ISystemArguments, transaction As DbTransaction, args As TruckLoadsReportCriteriaArguments) As DataTable
         Dim reportSPROC As String
         Dim selectList As String
         Dim groupByList As String
@@ -278,7 +278,7 @@ Partial Public Class ReportDataFactory
         Return result
     End Function
 
-    Public Shared Function GetSalesSummaryDataSource(sysArgs As ISystemArguments, transaction As DbTransaction, args As IFilterArguments, Optional includeNonInvoiced As Boolean = False) As DataTable
+    Public Shared Overloads Function GetSalesSummaryDataSource(sysArgs As ISystemArguments, transaction As DbTransaction, args As IFilterArguments, Optional includeNonInvoiced As Boolean = False) As DataTable
 
         Dim reportSPROC As String
         Dim selectList As String

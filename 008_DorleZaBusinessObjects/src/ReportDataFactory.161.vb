@@ -14,16 +14,6 @@ Partial Public Class ReportDataFactory : Implements IReportDataFactory
         ''' </summary>
         Public Const ViewTableName As String = "vw_PackrunDowntimePivot"
 
-        ''' <summary>
-        ''' Write-only: there is no getter, so a planting code filter cannot be read back through
-        ''' this class.
-        ''' </summary>
-        Public WriteOnly Property PlantingCode(Optional ByVal arithOperator As String = "=") As String
-            Set(value As String)
-                SetFilter(ViewTableName, FieldNames.PlantingCode, DbType.AnsiString, value, arithOperator, "Planting Code " & arithOperator & " " & Convert.ToString(value), FieldNames.PlantingCode)
-            End Set
-        End Property
-
         Public Sub SetStartDateTime(value As Date, description As String, Optional arithOperator As String = "=")
             ' The text uses the caller's description rather than the value, so a readable label
             ' can stand in for the raw date.

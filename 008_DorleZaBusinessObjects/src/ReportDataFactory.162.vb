@@ -669,15 +669,6 @@ Partial Public Class ReportDataFactory
 		Public Sub SetReceiptedQuantity(value As Decimal, description As String, Optional arithOperator As String = "=")
 			Call MyBase.SetFilter("vw_InstoreProductSummaryPivot", "ReceiptedQuantity", DbType.Decimal, value, arithOperator, "Receipted Quantity" & arithOperator & " " & description, "ReceiptedQuantity")
 		End Sub
-		Public Property ReceiptedQuantity(Optional arithOperator As String = "=") As Decimal
-			Get
-				' Returns 0D when unset, the same as a stored zero quantity.
-				Return MyBase.GetFilterValue(Of Decimal)("vw_InstoreProductSummaryPivot", "ReceiptedQuantity", 0D)
-			End Get
-			Set
-				Call MyBase.SetFilter("vw_InstoreProductSummaryPivot", "ReceiptedQuantity", DbType.Decimal, Value, arithOperator, "Receipted Quantity " & arithOperator & " " & Convert.ToString(Value), "ReceiptedQuantity")
-			End Set
-		End Property
 	#End Region
 
 

@@ -753,18 +753,6 @@ Partial Public Class ReportDataFactory
             MyBase.SetFilter(ViewTableName, "BrandDescription", DbType.AnsiString, value, arithOperator, "Brand Description" & arithOperator & " " & description, "BrandDescription")
         End Sub
 
-        Public Property BrandDescription(Optional ByVal arithOperator As String = "=") As String
-            Get
-                Return GetFilterValue(Of String)(ViewTableName, "BrandDescription", String.Empty)
-            End Get
-
-            Set(value As String)
-                ' arithOperator is supplied with the = default. This cannot be any other value in this case
-                ' super.SetFilter(TableName, FieldName,    DbType, Value, Arithmetic,    Description,                                               ParameterName)
-                MyBase.SetFilter(ViewTableName, "BrandDescription", DbType.AnsiString, value, arithOperator, "Brand Description " & arithOperator & " " & Convert.ToString(value), "BrandDescription")
-            End Set
-        End Property
-
 
     End Class
 End Class

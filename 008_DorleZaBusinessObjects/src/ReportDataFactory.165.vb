@@ -21,23 +21,6 @@ Partial Public Class ReportDataFactory
     Partial Public Class CreditDebitPalletReportCriteriaArguments
         Inherits FilterArguments
 
-        Public WriteOnly Property CreditDebitDate(Optional ByVal arithOperator As String = "=") As Date
-            Set(ByVal value As Date)
-
-                ' Stored under the plain field name, apart from the From and To bound names. The
-                ' description uses Convert.ToString, so unlike the range descriptions it includes
-                ' the time part.
-                SetFilter(ViewTableName,
-                           "CreditDebitDate",
-                           DbType.DateTime,
-                           value,
-                           arithOperator,
-                           "Credit Debit Date " & arithOperator & " " & Convert.ToString(value),
-                           "CreditDebitDate")
-
-            End Set
-        End Property
-
         ''' <summary>
         ''' Looks only in the dynamic filter store for CreditDebitDate. A fixed date set through the
         ''' other date members is read through those members instead.
@@ -757,13 +740,16 @@ Partial Public Class ReportDataFactory
         End Sub
 
         ''' <summary>
-        ''' Read-only: SetCustomerId is the only member here that sets this filter. arithOperator is
+        ''' SetCustomerId also sets this filter, with a description. arithOperator is
         ''' not used by the getter, which returns 0 when unset.
         ''' </summary>
-        Public ReadOnly Property CustomerId(Optional ByVal arithOperator As String = "=") As Int32
+        Public Property CustomerId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 Return GetFilterValue(Of Int32)(ViewTableName, "CustomerID", 0)
             End Get
+            Set(ByVal value As Integer)
+                SetFilter(ViewTableName, FieldNames.CustomerId, DbType.Int32, value, arithOperator, "Customer " & arithOperator & " " & Convert.ToString(value), FieldNames.CustomerId)
+            End Set
         End Property
 
     End Class

@@ -55,15 +55,6 @@ Partial Public Class ReportDataFactory
 
         End Class
 
-        ''' <summary>
-        ''' This property is write-only, so read the customer filter back through CustomerIds.
-        ''' The display text uses the raw ID, for example "Customer = 42".
-        ''' </summary>
-        Public WriteOnly Property CustomerId(Optional ByVal arithOperator As String = "=") As Integer
-            Set(ByVal value As Integer)
-                SetFilter(ViewTableName, FieldNames.CustomerId, DbType.Int32, value, arithOperator, "Customer " & arithOperator & " " & Convert.ToString(value), FieldNames.CustomerId)
-            End Set
-        End Property
         Public ReadOnly Property Customer_DataSource As DataTable
             Get
                 ' Returns Nothing until mSysArgs is set, so a combo bound to it must accept

@@ -201,7 +201,7 @@ Partial Public Class ReportDataFactory
     <RadPropertyKey(ViewTableName, "TippedDate")>
     <System.ComponentModel.DataAnnotations.UIHint("rsDateRangeControl")>
     <RadListFilter(True, 0)>
-    Default Public Property TippedDate(Optional ByVal arithOperator As String = "=") As Date
+    Public Property TippedDate(Optional ByVal arithOperator As String = "=") As Date
       Get
         Return GetFilterValue(ViewTableName, "TippedDate", Date.MinValue)
       End Get

@@ -16,16 +16,6 @@ Partial Public Class ReportDataFactory
         Inherits FilterArguments
 
         ''' <summary>
-        ''' This property is write-only, so a picking method filter cannot be read back through it,
-        ''' unlike the other Id filters.
-        ''' </summary>
-        Public Overloads WriteOnly Property PickingMethodId(Optional ByVal arithOperator As String = "=") As Integer
-            Set(ByVal value As Integer)
-                SetFilter(ViewTableName, FieldNames.PickingMethodId, DbType.Int32, value, arithOperator, "Picking Method " & arithOperator & " " & Convert.ToString(value), FieldNames.PickingMethodId)
-            End Set
-        End Property
-
-        ''' <summary>
         ''' Without mSysArgs there is nothing to query, so Nothing is returned. Each read constructs
         ''' a new PickingMethod and fetches the list again, so binding it repeatedly repeats the
         ''' fetch.

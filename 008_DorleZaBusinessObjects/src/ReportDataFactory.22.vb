@@ -1,23 +1,11 @@
 Imports Torvovia.Core
 
 Partial Public Class ReportDataFactory
-  Inherits Torvovia.Core.IReportDataFactory
+  Implements Torvovia.Core.IReportDataFactory
 
   Partial Public Class DespatchReportCriteriaArguments
     Inherits Torvovia.Core.FilterArguments
 
-    ''' <summary>
-    ''' Every criterion is stored under the view table, a field name and a parameter name. A getter
-    ''' finds a value only when it uses the same three strings as the setter. When adding a
-    ''' criterion, copy the field name exactly, including case such as "ProductGroupID". This
-    ''' criterion has only a setter, so its value cannot be read back through this class.
-    ''' </summary>
-    Public WriteOnly Property Pobox(Optional arithOperator As String = "=") As String
-      Set(value As String)
-        SetFilter(Me.ViewTableName, "POBOX", DbType.AnsiString, value, arithOperator,
-         "POBOX " & arithOperator & " " & Convert.ToString(value), "POBOX")
-      End Set
-    End Property
     ''' <summary>
     ''' The header text here has no space before the operator and uses the caller's description, not
     ''' the value. For example, a value of 12 with "&gt;=" and the description "12 trays" gives

@@ -3,7 +3,7 @@ Option Strict On
 
 Partial Public Class ReportDataFactory
 
-    Inherits Torvovia.Core.IReportDataFactory
+    Implements Torvovia.Core.IReportDataFactory
 
 #Region "Report Filter Objects"
 #Region "Despatch Reports"

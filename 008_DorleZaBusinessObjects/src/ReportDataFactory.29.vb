@@ -21,17 +21,6 @@ Partial Public Class ReportDataFactory
 #Region " Filter Field Property Selectors "
 
         ''' <summary>
-        ''' Write-only: the units filter can be set but not read back through this class.
-        ''' </summary>
-        WriteOnly Property TotalUnits(Optional ByVal arithOperator As String = "=") As Decimal
-            Set(ByVal value As Decimal)
-                ' The column name is bracketed because the view column holds a space; it matches
-                ' FieldNames.TotalUnits.
-                SetFilter(ViewTableName, "[Total Units]", DbType.Decimal, value, arithOperator, "[ Total  Units] " & arithOperator & " " & Convert.ToString(value), "TotalUnits")
-            End Set
-        End Property
-
-        ''' <summary>
         ''' The caller's description replaces the raw value in the readable text, so it can differ
         ''' from what is filtered; "=" with "A100" gives "Order Number= A100".
         ''' </summary>

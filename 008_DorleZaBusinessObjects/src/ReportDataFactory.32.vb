@@ -815,7 +815,6 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         ''' <param name="arithOperator">The arithmatic operator.</param>
         Public Sub SetOrderDate(ByVal value As DateTime, ByVal description As String, Optional ByVal arithOperator As String = "=")
-            ' This is the only way to set the order date filter, because OrderDate has no setter.
             ' The operator allows bounds such as ">=" alongside the value.
             SetFilter(ViewTableName, "OrderDate", DbType.DateTime, value, arithOperator, "Order Date" & arithOperator & " " & description, "OrderDate")
         End Sub
@@ -823,12 +822,17 @@ Partial Public Class ReportDataFactory
         ''' <summary> 
         ''' Gets the value for the filter field OrderDate.
         ''' </summary>
-        Public ReadOnly Property OrderDate(Optional ByVal arithOperator As String = "=") As DateTime
+        Public Property OrderDate(Optional ByVal arithOperator As String = "=") As DateTime
             Get
                 ' DateTime.MinValue is the fallback, so that value means no order date filter was
                 ' found. The operator argument is ignored.
                 Return GetFilterValue(Of DateTime)(ViewTableName, "OrderDate", DateTime.MinValue)
             End Get
+            Set(ByVal value As DateTime)
+                ' The description uses Convert.ToString, which formats the date with the current
+                ' culture and includes the time. The range setters use ToShortDateString instead.
+                SetFilter(ViewTableName, "OrderDate", DbType.DateTime, value, arithOperator, "Order Date " & arithOperator & " " & Convert.ToString(value), "OrderDate")
+            End Set
         End Property
 #End Region
 

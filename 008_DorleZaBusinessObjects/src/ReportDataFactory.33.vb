@@ -8,16 +8,6 @@ Partial Public Class ReportDataFactory : Implements IReportDataFactory
 
 #Region "Properties and Methods"
         ''' <summary>
-        ''' This property is write-only, so the booking reference cannot be read back through this
-        ''' class. The operator goes into both the filter and its description. For example,
-        ''' BookingRefNo("&lt;&gt;") = "B1" is described as "Booking Ref No &lt;&gt; B1".
-        ''' </summary>
-        WriteOnly Property BookingRefNo(Optional ByVal arithOperator As String = "=") As String
-            Set(ByVal value As String)
-                SetFilter(ViewTableName, "BookingRefNo", DbType.String, value, arithOperator, "Booking Ref No " & arithOperator & " " + Convert.ToString(value), "BookingRefNo")
-            End Set
-        End Property
-        ''' <summary>
         ''' Use this when the description should be caller-supplied text rather than the date's
         ''' default formatting. The value itself is still filtered as DbType.DateTime under the
         ''' parameter name "EstimatedDepartureDate".

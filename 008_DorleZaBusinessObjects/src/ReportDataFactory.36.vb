@@ -21,16 +21,6 @@ Partial Public Class ReportDataFactory
         Inherits FilterArguments
 
 
-        ''' <summary>
-        ''' Write-only, so the Module filter can be set here but not read back through this class.
-        ''' </summary>
-        <RadListFilter>
-        Public WriteOnly Property [Module](Optional ByVal arithOperator As String = "=") As String
-            Set(ByVal value As String)
-                SetFilter(ViewTableName, "Module", DbType.String, value, arithOperator, "Module " + arithOperator + " " + Convert.ToString(value), FieldNames.[Module])
-            End Set
-        End Property
-
 
         ''' <summary>
         ''' The description shows the caller's text rather than the raw value. For example,
@@ -492,7 +482,7 @@ Partial Public Class ReportDataFactory
         <RadPropertyKey(ViewTableName, "PaymentRunID")>
         <UIHint("MultiSelectPaymentRuns")>
         <DisplayName("Payment Run")>
-        Default Public Property PaymentRunId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property PaymentRunId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(ViewTableName, "PaymentRunID", Nothing)
             End Get

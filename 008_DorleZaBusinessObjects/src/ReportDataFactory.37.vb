@@ -740,16 +740,6 @@ Partial Public Class ReportDataFactory
             SetFilter(ViewTableName, "SupplierId", DbType.Int32, value, arithOperator:=arithOperator, description:=("Supplier" & arithOperator & " " & description), parameterName:="SupplierId")
         End Sub
 
-        ''' <summary>
-        ''' This property is read-only, so the filter is set only through SetSupplierId. The
-        ''' getter ignores arithOperator and returns 0 when no filter is set.
-        ''' </summary>
-        Public ReadOnly Property SupplierId(Optional arithOperator As String = "=") As Integer
-            Get
-                Return GetFilterValue(Of Integer)(ViewTableName, "SupplierId", 0)
-            End Get
-        End Property
-
     End Class
 
 

@@ -12,7 +12,7 @@ Imports DorleZa.Models.Constants.Enumerations
 Imports DorleZa.Models.Constants.Enumerations.Registry
 
 Partial Public Class ReportDataFactory
-    Inherits Torvovia.Core.IReportDataFactory
+    Implements Torvovia.Core.IReportDataFactory
 
 #Region " Product Report "
 
@@ -20,7 +20,7 @@ Partial Public Class ReportDataFactory
     ''' Returns the product report rows from dbo.vw_ProductReport, narrowed by the criteria in
     ''' args. Pass a transaction to read inside it, or Nothing to run on its own.
     ''' </summary>
-    Public Shared Function GetProductReportDataSource(ByVal sysArgs As ISystemArguments, ByVal transaction As System.Data.Common.DbTransaction, ByVal args As ProductReportCriteriaArguments) As DataTable
+    Public Shared Overloads Function GetProductReportDataSource(ByVal sysArgs As ISystemArguments, ByVal transaction As System.Data.Common.DbTransaction, ByVal args As ProductReportCriteriaArguments) As DataTable
         Dim commandText As String = "SELECT  *  FROM dbo.vw_ProductReport"
         ' Each alias turns a view column into a spaced heading, e.g. ProductCode comes back as
         ' "Product Code". Code that reads the returned table must use the aliased names.

@@ -13,15 +13,6 @@ Partial Public Class ReportDataFactory
     Inherits FilterArguments
 
     ''' <summary>
-    ''' Write-only, so the value set here cannot be read back through this class. The description
-    ''' shows the raw id: 17 with "=" gives "Grower Payment = 17".
-    ''' </summary>
-    Public WriteOnly Property GrowerPaymentId(Optional ByVal arithOperator As String = "=") As Integer
-      Set(ByVal value As Integer)
-        SetFilter(ViewTableName, FieldNames.GrowerPaymentId, DbType.Int32, value, arithOperator, "Grower Payment " & arithOperator & " " & Convert.ToString(value), FieldNames.GrowerPaymentId)
-      End Set
-    End Property
-    ''' <summary>
     ''' The Set methods take a caller-supplied description, such as a name picked from a list,
     ''' instead of showing the raw id. Unlike the property setter, no space is put before the
     ''' operator.

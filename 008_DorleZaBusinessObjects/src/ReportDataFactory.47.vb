@@ -564,7 +564,7 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         <RadPropertyKey(ViewTableName, "PackagingMaterialInventoryId")>
         <DisplayName("Packaging Material Inventory")>
-        Default Public Property PackagingMaterialInventoryId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property PackagingMaterialInventoryId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return Me.GetFilterValue(Of Integer)(ViewTableName, "PackagingMaterialInventoryId", 0)
 

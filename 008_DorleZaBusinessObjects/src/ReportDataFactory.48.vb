@@ -260,7 +260,7 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Property DespatchDate(Optional arithOperator As String = "=") As Date
             Get
-                Return GetFilterValue(Of Date)(ViewTableName, "DespatchDate", Interfaces.Constants.EmptyDateValue)
+                Return GetFilterValue(Of Date)(ViewTableName, "DespatchDate", Torvovia.Interfaces.Constants.EmptyDateValue)
             End Get
             Set(ByVal value As Date)
                 ' CStr on a Date follows the current culture and includes the time only when
@@ -335,7 +335,7 @@ Partial Public Class ReportDataFactory
 
         Property EstimatedArrivalDate(Optional arithOperator As String = "=") As Date
             Get
-                Return GetFilterValue(Of Date)(ViewTableName, "EstimatedArrivalDate", Interfaces.Constants.EmptyDateValue)
+                Return GetFilterValue(Of Date)(ViewTableName, "EstimatedArrivalDate", Torvovia.Interfaces.Constants.EmptyDateValue)
             End Get
             Set(ByVal value As Date)
                 SetFilter(ViewTableName, "EstimatedArrivalDate", DbType.DateTime, value, arithOperator, "Estimated Arrival Date" & arithOperator & " " & CStr(value), "EstimatedArrivalDate")
@@ -400,7 +400,7 @@ Partial Public Class ReportDataFactory
             Get
                 ' An unset filter reads as Interfaces.Constants.EmptyValue, not 0. Compare
                 ' against that constant when testing whether this filter is set.
-                Return GetFilterValue(Of Integer)(ViewTableName, "PalletSpaces", Interfaces.Constants.EmptyValue)
+                Return GetFilterValue(Of Integer)(ViewTableName, "PalletSpaces", Torvovia.Interfaces.Constants.EmptyValue)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(ViewTableName, "PalletSpaces", DbType.Int32, value, arithOperator, "Pallet Spaces" & arithOperator & " " & CStr(value), "PalletSpaces")
@@ -428,7 +428,7 @@ Partial Public Class ReportDataFactory
             Get
                 ' An unset filter reads as Interfaces.Constants.EmptyValue, unlike DespatchId,
                 ' which falls back to 0.
-                Return GetFilterValue(Of Integer)(ViewTableName, "OrderID", Interfaces.Constants.EmptyValue)
+                Return GetFilterValue(Of Integer)(ViewTableName, "OrderID", Torvovia.Interfaces.Constants.EmptyValue)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(ViewTableName, "OrderID", DbType.Int32, value, arithOperator, "Order" & arithOperator & " " & CStr(value), "OrderID")
@@ -485,7 +485,7 @@ Partial Public Class ReportDataFactory
 
         Property OrderTypeId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)(ViewTableName, "OrderTypeID", Interfaces.Constants.EmptyValue)
+                Return GetFilterValue(Of Integer)(ViewTableName, "OrderTypeID", Torvovia.Interfaces.Constants.EmptyValue)
             End Get
             Set(ByVal value As Integer)
                 SetFilter(ViewTableName, "OrderTypeID", DbType.Int32, value, arithOperator, "Order Type" & arithOperator & " " & CStr(value), "OrderTypeID")

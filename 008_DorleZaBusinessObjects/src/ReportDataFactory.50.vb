@@ -1111,7 +1111,7 @@ Partial Public Class ReportDataFactory
         End Property
 
         ''' <summary>
-        ''' The only way to set SourceRoad, since the property has no setter.
+        ''' Sets SourceRoad with a description.
         ''' </summary>
         Public Sub SetSourceRoad(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")
             SetFilter(ViewTableName, _
@@ -1123,21 +1123,6 @@ Partial Public Class ReportDataFactory
                FieldNames.SourceRoad)
 
         End Sub
-
-        ''' <summary>
-        ''' Read-only: this filter can only be set through SetSourceRoad, whose summary uses the
-        ''' caller's description. The getter returns String.Empty when unset.
-        ''' </summary>
-        <RadPropertyKey(ViewTableName, FieldNames.SourceRoad)> _
-        Public ReadOnly Property SourceRoad(Optional ByVal arithOperator As String = "=") As String
-            Get
-                Return GetFilterValue(Of String)(ViewTableName, _
-                    FieldNames.SourceRoad, _
-                    String.Empty)
-
-            End Get
-
-        End Property
 
 
     End Class 'DespatchSalesInvoiceCriteriaArguments

@@ -549,14 +549,6 @@ Partial Public Class ReportDataFactory
         Public Sub SetProductSizeCode(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")
             SetFilter(ViewTableName, "ProductSizeCode", DbType.String, value, arithOperator, "Product Size Code" & arithOperator & " " & description, "ProductSizeCode")
         End Sub
-        Public Property ProductSizeCode(Optional ByVal arithOperator As String = "=") As String
-            Get
-                Return GetFilterValue(Of String)(ViewTableName, "ProductSizeCode", String.Empty)
-            End Get
-            Set(ByVal value As String)
-                SetFilter(ViewTableName, "ProductSizeCode", DbType.String, value, arithOperator, "Product Size Code " & arithOperator & " " & Convert.ToString(value), "ProductSizeCode")
-            End Set
-        End Property
 
 #End Region
 

@@ -42,20 +42,6 @@ Partial Public Class ReportDataFactory
         End Class
 
         ''' <summary>
-        ''' Write-only: a labour cost filter can be set here, but there is no typed getter for it.
-        ''' LabourCost("&gt;=") = 1500.5D gives the description "[Labour Cost] &gt;= 1500.5".
-        ''' Convert.ToString uses the current culture, so a comma-decimal culture shows "1500,5".
-        ''' </summary>
-        Public WriteOnly Property LabourCost(Optional ByVal arithOperator As String = "=") As Decimal
-            Set(ByVal value As Decimal)
-                SetFilter(ViewTableName,
-                          FieldNames.LabourCost,
-                          DbType.Decimal,
-                          value, arithOperator, FieldNames.LabourCost & " " & arithOperator & " " & Convert.ToString(value), "LabourCost")
-            End Set
-        End Property
-
-        ''' <summary>
         ''' The Set* methods take the description from the caller instead of formatting the value,
         ''' and put no space between the label and the operator. The property setters build the
         ''' description from the value instead.
@@ -683,13 +669,15 @@ Partial Public Class ReportDataFactory
         End Sub
 
         ''' <summary>
-        ''' Read-only: the only way to set an order type filter is SetOrderTypeId, which also takes
-        ''' the description text.
+        ''' SetOrderTypeId also sets an order type filter, and takes the description text.
         ''' </summary>
-        Public ReadOnly Property OrderTypeId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property OrderTypeId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(ViewTableName, "OrderTypeID", 0)
             End Get
+            Set(value As Integer)
+                SetFilter(ViewTableName, "OrderTypeID", DbType.Int32, value, arithOperator, "Order Type " & arithOperator & " " & Convert.ToString(value), "OrderTypeID")
+            End Set
         End Property
 
     End Class

@@ -21,17 +21,6 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Const ViewTableName As String = "vw_CreditNoteReport"
 
-        ''' <summary>
-        ''' This is the single-value form. It writes the same "OrderTypeID" key that
-        ''' OrderTypeIds and SetOrderTypeIds read and write, so all three address one filter
-        ''' entry. The text uses the raw id: value 3 with "&gt;" gives "Order Type &gt; 3".
-        ''' </summary>
-        Public WriteOnly Property OrderTypeId(Optional arithOperator As String = "=") As Integer
-            Set(value As Integer)
-                SetFilter(ViewTableName, "OrderTypeID", DbType.Int32, value, arithOperator, "Order Type " & arithOperator & " " & Convert.ToString(value), "OrderTypeID")
-            End Set
-        End Property
-
         Public Property OrderTypeIds As List(Of Object)
             Get
                 Dim filterParameter As FilterParameter = GetFilterParameter(ViewTableName, "OrderTypeID")
@@ -549,16 +538,6 @@ Partial Public Class ReportDataFactory
                 ' enum value.
                 SetYesNoAnyStateFilter(ViewTableName, "GSTApplicableProduct", value, arithOperator, "GSTApplicable Product" & arithOperator & " " & Convert.ToString(CInt(value)))
             End Set
-        End Property
-
-        ''' <summary>
-        ''' This property is read-only, and nothing in this class writes "Exported". It reports
-        ''' whatever filter is stored under that column for this view, or Any when none is.
-        ''' </summary>
-        Public ReadOnly Property Exported(Optional arithOperator As String = "=") As Torvovia.Core.Data.YesNoAnyState
-            Get
-                Return GetFilterValue(Of Torvovia.Core.Data.YesNoAnyState)(ViewTableName, "Exported", Torvovia.Core.Data.YesNoAnyState.Any)
-            End Get
         End Property
 
     End Class

@@ -922,8 +922,7 @@ Partial Public Class ReportDataFactory
         End Sub
 
         ''' <summary>
-        ''' Single product colour filter. This method is the only way to set the colour filter here,
-        ''' because PackProductColourId is read-only.
+        ''' Single product colour filter, set with a description.
         ''' </summary>
         Public Sub SetPackProductColourId(ByVal value As Integer, ByVal description As String, Optional arithOperator As String = "=")
             SetFilter(Table:="cte_ProductDetails_1",
@@ -936,13 +935,17 @@ Partial Public Class ReportDataFactory
         End Sub
 
         ''' <summary>
-        ''' Read-only. The operator argument has no effect because there is no setter.
+        ''' The getter ignores the operator argument.
         ''' </summary>
-        Public ReadOnly Property PackProductColourId(Optional arithOperator As String = "=") As Integer
+        Public Property PackProductColourId(Optional arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(Table:="cte_ProductDetails_1",
                                             FieldName:="ProductColourId")
             End Get
+            Set(value As Integer)
+                SetFilter("cte_ProductDetails_1", "ProductColourId", Global.System.Data.DbType.Int32,
+                    value, arithOperator, "Pack Product Colour " & arithOperator & " " & Convert.ToString(value), "PackProductColourId")
+            End Set
         End Property
 
     End Class

@@ -11,20 +11,6 @@ Partial Public Class ReportDataFactory
 
 #Region "Product Attribute: Product Colour"
 
-        ''' <summary>
-        ''' This property is write-only, so the chosen colour is read back through
-        ''' PackProductColourIds. The description embeds the operator and the value, e.g. "Pack
-        ''' Product Colour = 5".
-        ''' </summary>
-        Public WriteOnly Property PackProductColourId _
-                (Optional arithOperator As String = "=") _
-                As Integer
-            Set(value As Integer)
-                SetFilter("cte_ProductDetails_1", "ProductColourId", Global.System.Data.DbType.Int32,
-                    value, arithOperator, "Pack Product Colour " & arithOperator & " " & Convert.ToString(value), "PackProductColourId")
-            End Set
-        End Property
-
         Public ReadOnly Property PackProductColour_DataSource() As Global.System.Data.DataTable
             Get
                 ' Returns Nothing until mSysArgs is set, so callers binding this to a list

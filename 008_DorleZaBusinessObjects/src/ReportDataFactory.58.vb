@@ -116,17 +116,6 @@ Partial Public Class ReportDataFactory
     End Class
 
     ''' <summary>
-    ''' This property is write-only. Read the value back through SubVarietyIds, which returns it
-    ''' as a one-item list. The operator goes into both the filter and its description, so
-    ''' SubVarietyId("&gt;") = 5 is described as "SubVariety &gt; 5".
-    ''' </summary>
-    Public WriteOnly Property SubVarietyId(Optional ByVal arithOperator As String = "=") As Integer
-      Set(ByVal value As Integer)
-        Me.SetFilter(String.Empty, FieldNames.SubVarietyId, DbType.Int32, value, arithOperator,
-                     "SubVariety " & arithOperator & " " & Convert.ToString(value), FieldNames.SubVarietyId)
-      End Set
-    End Property
-    ''' <summary>
     ''' Returns Nothing until mSysArgs is set, so callers must check before binding.
     ''' </summary>
     Public ReadOnly Property SubVariety_DataSource() As DataTable

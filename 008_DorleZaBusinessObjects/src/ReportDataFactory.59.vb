@@ -907,12 +907,17 @@ Partial Public Class ReportDataFactory
         End Sub
 
         ''' <summary>
-        ''' This property is read-only. The value is set only through SetPalletStatusDescription.
+        ''' SetPalletStatusDescription also sets the value.
         ''' </summary>
-        Public ReadOnly Property PalletStatusDescription(Optional arithOperator As String = "=") As String
+        Public Property PalletStatusDescription(Optional arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(ViewTableName, "PalletStatusDescription", String.Empty)
             End Get
+            Set(ByVal value As String)
+              mSysArgs.SetFilter(ViewTableName, "PalletStatusDescription", DbType.String, value, arithOperator,
+                                 GenerateFilterDescription("Pallet Status Description", arithOperator, value),
+                                 "PalletStatusDescription")
+            End Set
         End Property
 
     End Class

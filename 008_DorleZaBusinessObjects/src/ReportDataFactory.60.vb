@@ -3,7 +3,7 @@ Imports Torvovia.Core.Data
 Imports DorleZa.Models
 
 Partial Public Class ReportDataFactory
-  Inherits Torvovia.Core.IReportDataFactory
+  Implements Torvovia.Core.IReportDataFactory
 
 #Region " PalletReportCriteriaArguments"
 
@@ -12,17 +12,6 @@ Partial Public Class ReportDataFactory
   ' Define the View Table for this Filters Class
   Partial Public Class PalletReportCriteriaArguments
     Inherits Torvovia.Core.FilterArguments
-
-    ''' <summary>
-    ''' Write-only, so the value can be set here but not read back through this class.
-    ''' </summary>
-    Public WriteOnly Property PalletStatusDescription(Optional ByVal arithOperator As String = "=") As String
-      Set(ByVal value As String)
-        mSysArgs.SetFilter(ViewTableName, "PalletStatusDescription", DbType.String, value, arithOperator,
-                           GenerateFilterDescription("Pallet Status Description", arithOperator, value),
-                           "PalletStatusDescription")
-      End Set
-    End Property
 
     Public Sub SetPackStatusIds(values As List(Of Object))
       Dim description As String = String.Empty
@@ -729,13 +718,18 @@ Partial Public Class ReportDataFactory
                    "ProduceCode")
     End Sub
     ''' <summary>
-    ''' Unlike the other code properties, this one is read-only. A produce code filter can only be
-    ''' set through SetProduceCode.
+    ''' SetProduceCode also sets a produce code filter.
     ''' </summary>
-    Public ReadOnly Property ProduceCode(Optional ByVal arithOperator As String = "=") As String
+    Public Property ProduceCode(Optional ByVal arithOperator As String = "=") As String
       Get
         Return GetFilterValue(Of String)(ViewTableName, "ProduceCode", Nothing)
       End Get
+      Set(value As String)
+          ' The operator goes into both the filter and the text. ProduceCode(">=") = "A1"
+          ' gives "Produce Code >= A1", and a Nothing value shows as nothing after the
+          ' operator.
+          SetFilter(ViewTableName, "ProduceCode", DbType.String, value, arithOperator, "Produce Code " & arithOperator & " " & Convert.ToString(value), "ProduceCode")
+      End Set
     End Property
 
   End Class

@@ -11,19 +11,6 @@ Partial Public Class ReportDataFactory
 
 #Region " vw_PalletReport "
 
-        ''' <summary>
-        ''' Set a filter parameter for Location Room Code on the vw_PalletReport view.
-        ''' </summary>
-        ''' <param name="arithOperator">[Optional]. System.String containing the arithmetic operator to apply to the value in filtering the criteria. Defaults to "=".</param>
-        ''' <remarks></remarks>
-        Public WriteOnly Property LocationRoomCode(Optional ByVal [arithOperator] As String = "=") As String
-            Set(ByVal value As String)
-                ' The description uses the raw value. The "&" operator treats Nothing as an empty
-                ' string, so a Nothing value gives "Location Room Code = ".
-                SetFilter(ViewTableName, "LocationRoomCode", DbType.String, value, [arithOperator], "Location Room Code " & [arithOperator] & " " & System.Convert.ToString(value), "LocationRoomCode")
-            End Set
-        End Property
-
         '''<summary>
         ''' Set a filter parameter for Picking Method Description on the vw_PalletReport view.
         ''' </summary>

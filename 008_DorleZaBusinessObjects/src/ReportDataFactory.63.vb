@@ -618,14 +618,16 @@ Partial Public Class ReportDataFactory : Implements Torvovia.Core.IReportDataFac
         End Sub
 
         ''' <summary>
-        ''' Read-only; within this class the supplier code filter is set only through
-        ''' SetPackSupplierCode. Returns String.Empty when none is set, whatever operator is
-        ''' passed.
+        ''' SetPackSupplierCode also sets the supplier code filter. Returns String.Empty when none
+        ''' is set, whatever operator is passed.
         ''' </summary>
-        ReadOnly Property PackSupplierCode(Optional arithOperator As String = "=") As String
+        Property PackSupplierCode(Optional arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(ViewTableName, "PackSupplierCode", String.Empty)
             End Get
+            Set(value As String)
+              SetFilter(ViewTableName, "PackSupplierCode", DbType.String, value, arithOperator, $"Pack Supplier Code {arithOperator} {System.Convert.ToString(value)}", "PackSupplierCode")
+            End Set
         End Property
     End Class
 End Class

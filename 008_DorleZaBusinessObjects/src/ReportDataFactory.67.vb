@@ -644,21 +644,23 @@ Partial Public Class ReportDataFactory : Implements IReportDataFactory
     End Sub
 
     ''' <summary>
-    ''' The key "CustomerGroupID" must match the one CustomerGroupId reads, or the read-only
-    ''' property will always return 0.
+    ''' The key "CustomerGroupID" must match the one CustomerGroupId reads, or the property
+    ''' will always return 0.
     ''' </summary>
     Public Sub SetCustomerGroupId(value As Integer, description As String, Optional arithOperator As String = "=")
       SetFilter(ViewTableName, "CustomerGroupID", DbType.Int32, value, arithOperator, "Customer Group" + arithOperator + " " + description, "CustomerGroupID")
     End Sub
 
     ''' <summary>
-    ''' Read-only, so the customer group id filter can only be set through SetCustomerGroupId, which
-    ''' also requires a label. Returns 0 when unset.
+    ''' SetCustomerGroupId also sets the customer group id filter, with a label. Returns 0 when unset.
     ''' </summary>
-    Public ReadOnly Property CustomerGroupId(Optional arithOperator As String = "=") As Integer
+    Public Property CustomerGroupId(Optional arithOperator As String = "=") As Integer
       Get
         Return GetFilterValue(Of Integer)(ViewTableName, "CustomerGroupID", 0)
       End Get
+      Set(ByVal value As Integer)
+          SetFilter(ViewTableName, "CustomerGroupID", DbType.Int32, value, arithOperator, "Customer Group " & arithOperator & " " & Convert.ToString(value), "CustomerGroupID")
+      End Set
     End Property
   End Class
 

@@ -13,16 +13,6 @@ Partial Public Class ReportDataFactory
 #Region "Customer Group Filters"
 
         ''' <summary>
-        ''' Write-only. It stores a single Integer under the same "CustomerGroupID" key that
-        ''' CustomerGroupIds reads, which is why that getter also accepts a non-list value.
-        ''' </summary>
-        Public WriteOnly Property CustomerGroupId(Optional ByVal arithOperator As String = "=") As Integer
-            Set(ByVal value As Integer)
-                SetFilter(ViewTableName, "CustomerGroupID", DbType.Int32, value, arithOperator, "Customer Group " & arithOperator & " " & Convert.ToString(value), "CustomerGroupID")
-            End Set
-        End Property
-
-        ''' <summary>
         ''' Returns Nothing until mSysArgs is set. Each read builds a new CustomerGroup and calls
         ''' FetchListForComboControl again, so bind the result once rather than reading it
         ''' repeatedly.
@@ -580,14 +570,6 @@ Partial Public Class ReportDataFactory
         Public Sub SetCurrencyDescription(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")
             SetFilter(ViewTableName, "CurrencyDescription", DbType.AnsiString, value, arithOperator, "Currency Description" & arithOperator & " " & description, "CurrencyDescription")
         End Sub
-        Public Property CurrencyDescription(Optional ByVal arithOperator As String = "=") As String
-            Get
-                Return GetFilterValue(Of String)(ViewTableName, "CurrencyDescription", String.Empty)
-            End Get
-            Set(ByVal value As String)
-                SetFilter(ViewTableName, "CurrencyDescription", DbType.AnsiString, value, arithOperator, "Currency Description " & arithOperator & " " & Convert.ToString(value), "CurrencyDescription")
-            End Set
-        End Property
 
 #End Region
 

@@ -337,7 +337,7 @@ Partial Public Class ReportDataFactory
         <RadPropertyKey(ViewTableName, "PaymentRunID")>
         <RadListFilter(True, 0)>
         <UIHint("MultiSelectPaymentRunIds")>
-        Default Public Property PaymentRunId(Optional arithOperator As String = "=") As Integer
+        Public Property PaymentRunId(Optional arithOperator As String = "=") As Integer
             Get
                 ' PaymentRunId is the Default property, so criteria(">") = 5 and criteria() read
                 ' and write this same filter. The getter ignores arithOperator and returns 0 when

@@ -50,17 +50,6 @@ Partial Public Class ReportDataFactory
 #End Region
 
 #Region " Property PoolByGrade As YesNoAnyState "
-        ''' <summary>
-        ''' Set-only: this class gives no way to read the grade pooling filter back, unlike
-        ''' PoolByHandlingUnit and PoolByProductSize.
-        ''' </summary>
-        Public WriteOnly Property PoolByGrade(Optional ByVal arithOperator As String = "=") As YesNoAnyState
-            Set(ByVal value As YesNoAnyState)
-                ' The label has no space before the operator, so "=" with a value gives "Pool By
-                ' Grade= " followed by the value's string form.
-                SetYesNoAnyStateFilter(ViewTableName, FieldNames.PoolByGrade, value, arithOperator, "Pool By Grade" & arithOperator & " " & Convert.ToString(value))
-            End Set
-        End Property
 #End Region
 #Region " Property PoolByHandlingUnit As YesNoAnyState "
         ''' <summary>

@@ -89,7 +89,7 @@ Partial Public Class ReportDataFactory
         ''' <summary> Gets/Sets the FilterParameter for the <see cref = "PalletNumber">PalletNumber</see> property </summary>
         <DisplayName("Pallet Number")>
         <RadPropertyKey(ViewTableName, "PalletNumber")>
-        Public Default Property PalletNumber(Optional arithOperator As String = "=") As String
+        Public Property PalletNumber(Optional arithOperator As String = "=") As String
             Get
                 ' This is the class's default property, so criteria(">=") = "P1" sets a
                 ' pallet-number filter with ">=". The getter ignores arithOperator and returns the
@@ -702,12 +702,13 @@ Partial Public Class ReportDataFactory
                     "CustomerCode")
         End Sub
         ''' <summary> Gets the FilterParameter for the <see cref = "CustomerCode">CustomerCode</see> property </summary>
-        Public ReadOnly Property CustomerCode(Optional arithOperator As String = "=") As String
+        Public Property CustomerCode(Optional arithOperator As String = "=") As String
             Get
-                ' This property has no setter, so SetCustomerCode is the only way this class
-                ' writes the CustomerCode filter.
                 Return GetFilterValue(ViewTableName, "CustomerCode", String.Empty)
             End Get
+            Set(ByVal value As String)
+                SetFilter(ViewTableName, FieldNames.CustomerCode, DbType.String, value, arithOperator, "Customer Code " & arithOperator & " " & Convert.ToString(value), FieldNames.CustomerCode)
+            End Set
         End Property
 
     End Class

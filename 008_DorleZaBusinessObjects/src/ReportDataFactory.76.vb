@@ -15,17 +15,6 @@ Partial Public Class ReportDataFactory
         Inherits FilterArguments
 
         ''' <summary>
-        '''  Sets value for filter on CustomerCode.
-        ''' </summary>
-        Public WriteOnly Property CustomerCode(Optional ByVal arithOperator As String = "=") As String
-            Set(ByVal value As String)
-                ' Write-only: with no getter, a CustomerCode filter cannot be read back through
-                ' this class.
-                SetFilter(ViewTableName, FieldNames.CustomerCode, DbType.String, value, arithOperator, "Customer Code " & arithOperator & " " & Convert.ToString(value), FieldNames.CustomerCode)
-            End Set
-        End Property
-
-        ''' <summary>
         '''  Sets value for filter on CustomerDescription.
         '''  Supplies value and description to be displayed for filter.
         ''' </summary>

@@ -1,5 +1,6 @@
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
+Imports YesNoAnyState = Torvovia.Core.Data.YesNoAnyState
 Partial Public Class ReportDataFactory
     Implements IReportDataFactory
 
@@ -259,11 +260,11 @@ Partial Public Class ReportDataFactory
         End Property
         ''' <summary>
         ''' There is no Set method taking separate readable text here. The setter goes through
-        ''' SetYesNoAnyStateFilter, and the getter falls back to BothOrNotApplicable when unset.
+        ''' SetYesNoAnyStateFilter, and the getter falls back to Any when unset.
         ''' </summary>
         Public Property PackingChargeApplicable(Optional arithOperator As String = "=") As YesNoAnyState
             Get
-                Return Me.GetFilterValue(Of YesNoAnyState)(ViewTableName, FieldNames.PackingChargeApplicable, YesNoAnyState.BothOrNotApplicable)
+                Return Me.GetFilterValue(Of YesNoAnyState)(ViewTableName, FieldNames.PackingChargeApplicable, YesNoAnyState.Any)
             End Get
             Set(value As YesNoAnyState)
                 ' The description shows the enum's numeric value through CInt, not its name.
@@ -288,7 +289,7 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property GrowerPaymentApplicable(Optional arithOperator As String = "=") As YesNoAnyState
             Get
-                Return Me.GetFilterValue(Of YesNoAnyState)(ViewTableName, FieldNames.GrowerPaymentApplicable, YesNoAnyState.BothOrNotApplicable)
+                Return Me.GetFilterValue(Of YesNoAnyState)(ViewTableName, FieldNames.GrowerPaymentApplicable, YesNoAnyState.Any)
             End Get
             Set(value As YesNoAnyState)
                 Me.SetYesNoAnyStateFilter(ViewTableName, FieldNames.GrowerPaymentApplicable, value, arithOperator, $"Grower Payment Applicable{arithOperator} {Convert.ToString(CInt(value))}")
@@ -584,15 +585,6 @@ Partial Public Class ReportDataFactory
             Me.SetFilter(ViewTableName, "[Returned Empty]", DbType.Int32, value, arithOperator, $"[ Returned  Empty]{arithOperator} {description}", "ReturnedEmpty")
         End Sub
 
-        ''' <summary>
-        ''' Read-only. The only shown way to set this filter is SetReturnedEmpty, and it returns 0
-        ''' when no filter is set.
-        ''' </summary>
-        Public ReadOnly Property ReturnedEmpty(Optional arithOperator As String = "=") As Integer
-            Get
-                Return Me.GetFilterValue(Of Integer)(ViewTableName, "[Returned Empty]", 0I)
-            End Get
-        End Property
     End Class
 #End Region
 

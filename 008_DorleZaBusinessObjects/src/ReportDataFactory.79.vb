@@ -605,11 +605,10 @@ Partial Public Class ReportDataFactory
     End Sub
 
     ''' <summary>
-    ''' NameOf gives the literal "MultiSelectServiceInvoices", checked at compile time against a
-    ''' member of that name.
+    ''' The UIHint "MultiSelectServiceInvoices" asks for the multi-select list of service invoices.
     ''' </summary>
     <DisplayName("Service Invoice"),
-     RadPropertyKey(ViewTableName, "ServiceInvoiceId"), UIHint(NameOf(MultiSelectServiceInvoices)), RadListFilter(True)>
+     RadPropertyKey(ViewTableName, "ServiceInvoiceId"), UIHint("MultiSelectServiceInvoices"), RadListFilter(True)>
     Public Property ServiceInvoiceId(Optional ByVal arithOperator As String = "=") As Integer
       Get
         Return GetFilterValue(ViewTableName, "ServiceInvoiceId", 0)
@@ -699,13 +698,17 @@ Partial Public Class ReportDataFactory
     End Sub
 
     ''' <summary>
-    ''' Read-only, so this quantity can be set only through SetQuantity, which requires a
-    ''' description. Decimal.Zero is passed as the default.
+    ''' SetQuantity also sets this quantity, with a description. Decimal.Zero is passed as the
+    ''' default.
     ''' </summary>
-    Public ReadOnly Property Quantity(Optional ByVal arithOperator As String = "=") As Decimal
+    Public Property Quantity(Optional ByVal arithOperator As String = "=") As Decimal
       Get
         Return GetFilterValue(ViewTableName, "Quantity", Decimal.Zero)
       End Get
+      Set(ByVal value As Decimal)
+          SetFilter(ViewTableName, DBFieldPrefix & "Quantity", DbType.Decimal, value, arithOperator,
+                    DBFieldPrefix & "Quantity" & " " & arithOperator & " " & Convert.ToString(value), "Quantity")
+      End Set
     End Property
   End Class
 

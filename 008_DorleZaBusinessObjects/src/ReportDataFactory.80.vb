@@ -15,17 +15,6 @@ Partial Public Class ReportDataFactory : Implements IReportDataFactory
         Partial Public Class ServiceInvoiceSummaryReportCriteriaArguments
             Inherits FilterArguments
 
-            ''' <summary>
-            ''' Set-only numeric filter on the Quantity column. Quantity("&gt;=") = 10 shows the
-            ''' prefix followed by "Quantity &gt;= 10".
-            ''' </summary>
-            Public WriteOnly Property Quantity(Optional ByVal arithOperator As String = "=") As Decimal
-                Set(ByVal value As Decimal)
-                    SetFilter(ViewTableName, DBFieldPrefix & "Quantity", DbType.Decimal, value, arithOperator,
-                              DBFieldPrefix & "Quantity" & " " & arithOperator & " " & Convert.ToString(value), "Quantity")
-                End Set
-            End Property
-
 
             ''' <summary>
             ''' The display text joins label, operator and description with no space before the

@@ -81,18 +81,6 @@ Partial Public Class ReportDataFactory
     End Class
 
     ''' <summary>
-    ''' Sets the filter parameters for the Argument object
-    ''' </summary>
-    ''' <remarks></remarks>
-    Public WriteOnly Property EstimatedArrivalDate(Optional arithOperator As String = "=") As DateTime
-      Set(value As DateTime)
-        ' Convert.ToString gives the full date and time in the current culture. This description
-        ' therefore includes the time part, unlike the range setters, which use ToShortDateString.
-        SetFilter(ViewTableName, ServiceInvoiceSummaryReportCriteriaArguments.FieldNames.EstimatedArrivalDate, DbType.DateTime, value, arithOperator, "Estimated Arrival Date " & arithOperator & " " & Convert.ToString(value), ServiceInvoiceSummaryReportCriteriaArguments.FieldNames.EstimatedArrivalDate)
-      End Set
-    End Property
-
-    ''' <summary>
     ''' Determines whether the specified EstimatedArrivalDate property has a dynamic filter assigned to it
     ''' </summary>
     ''' <returns>Boolean Flag indicating True or False</returns>
@@ -442,7 +430,7 @@ Partial Public Class ReportDataFactory
     ''' edits.
     ''' </summary>
     <DisplayName("Inwards Receipt")>
-    <RadPropertyKeyAttribute(ViewTableName, ProductPricePerformanceCriteriaArguments.FieldNames.InwardsReceiptId)>
+    <RadPropertyKey(ViewTableName, ProductPricePerformanceCriteriaArguments.FieldNames.InwardsReceiptId)>
     Public Property InwardsReceiptId(Optional arithOperator As String = "=") As Integer
       Get
         ' Returns 0 when no filter is set; the arithOperator argument plays no part in reading.
@@ -753,7 +741,7 @@ Partial Public Class ReportDataFactory
     ''' the same filter is InwardsReceiptIds.
     ''' </summary>
     <DisplayName("Inwards Receipt")>
-    <RadPropertyKeyAttribute(ViewTableName, CriteriaArguments.FieldNames.InwardsReceiptId), RadListFilter(True, 0)>
+    <RadPropertyKey(ViewTableName, CriteriaArguments.FieldNames.InwardsReceiptId), RadListFilter(True, 0)>
     <UIHint("MultiSelectInwardsReceipts")>
     Public Property InwardsReceiptId(Optional arithOperator As String = "=") As Integer
       Get

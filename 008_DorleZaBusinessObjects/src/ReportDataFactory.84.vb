@@ -22,7 +22,7 @@ Partial Public Class ReportDataFactory
         <Torvovia.Interfaces.RadListFilter(True, 0)>
         <UIHint("MultiSelectInwardsReceipts"), RadPropertyKey(ViewTableName, "InwardsReceiptId")>
         <DisplayName("Inwards Receipt")>
-        Default Public Property InwardsReceiptId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property InwardsReceiptId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' The operator argument is ignored when reading. The stored value comes back
                 ' whatever operator was used, and 0 is passed as the fallback.
@@ -228,7 +228,7 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         <Torvovia.Interfaces.RadPropertyKey("vw_PackagingTransactionReport", "TransHeaderId")>
         <DisplayName("Trans Header")>
-        Default Public Property TransHeaderId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property TransHeaderId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(ViewTableName, "TransHeaderId", 0)
             End Get
@@ -586,16 +586,6 @@ Partial Public Class ReportDataFactory
         Public Sub SetFacilityId(ByVal value As Integer, ByVal description As String, Optional ByVal arithOperator As String = "=")
             SetFilter(ViewTableName, "FacilityId", DbType.Int32, value, arithOperator, "Facility" & arithOperator & " " & description, "FacilityId")
         End Sub
-
-        ''' <summary>
-        ''' This property is read-only. SetFacilityId is the way to set it, and it takes a
-        ''' description for the caption.
-        ''' </summary>
-        Public ReadOnly Property FacilityId(Optional ByVal arithOperator As String = "=") As Integer
-            Get
-                Return GetFilterValue(Of Integer)(ViewTableName, "FacilityId", 0)
-            End Get
-        End Property
 
     End Class
 

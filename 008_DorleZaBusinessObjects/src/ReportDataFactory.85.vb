@@ -629,15 +629,6 @@ Partial Public Class ReportDataFactory
 		Public Shadows Sub SetSupplierId(value As Integer, description As String, Optional arithOperator As String = "=")
 			SetFilter(ViewTableName, "SupplierId", DbType.Int32, value, arithOperator, "Supplier" & arithOperator & " " & description, "SupplierId")
 		End Sub
-		Public Shadows Property SupplierId(Optional arithOperator As String = "=") As Integer
-			Set(value As Integer)
-				SetFilter(ViewTableName, "SupplierId", DbType.Int32, value, arithOperator, $"Supplier {arithOperator} {Convert.ToString(value)}", "SupplierId")
-			End Set
-			Get
-				' Returns 0 when no supplier filter is set.
-				Return GetFilterValue(Of Integer)(ViewTableName, "SupplierId", 0)
-			End Get
-		End Property
 
 	End Class
 End Class

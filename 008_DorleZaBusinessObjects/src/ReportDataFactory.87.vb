@@ -13,16 +13,6 @@ Partial Public Class ReportDataFactory
         Inherits Torvovia.Core.FilterArguments
 
         ''' <summary>
-        ''' Write-only, with no getter, so a caller that needs the chosen picking method back must
-        ''' keep its own copy. The report text repeats the raw value after the operator.
-        ''' </summary>
-        Public WriteOnly Property PickingMethodDescription(Optional arithOperator As String = "=") As String
-            Set(value As String)
-                SetFilter(ViewTableName, NameOf(PickingMethodDescription), DbType.String, value, arithOperator, "Picking Method Description " & arithOperator & " " & Convert.ToString(value), NameOf(PickingMethodDescription))
-            End Set
-        End Property
-
-        ''' <summary>
         ''' Use this instead of the VarietyId setter when the report should print a name rather than
         ''' the number. SetVarietyId(12, "Gala") prints "Variety= Gala", while VarietyId = 12 prints
         ''' "Variety = 12".

@@ -627,14 +627,6 @@ Partial Public Class ReportDataFactory
 		Public Sub SetPickingMethodCode(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")
 			Me.SetFilter(ViewTableName, "PickingMethodCode", DbType.String, value, arithOperator, "Picking Method Code" & arithOperator & " " & description, "PickingMethodCode")
 		End Sub
-		Public Property PickingMethodCode(Optional ByVal arithOperator As String = "=") As String
-			Get
-				Return Me.GetFilterValue(Of String)(ViewTableName, "PickingMethodCode", String.Empty)
-			End Get
-			Set(ByVal value As String)
-				Me.SetFilter(ViewTableName, "PickingMethodCode", DbType.String, value, arithOperator, "Picking Method Code " & arithOperator & " " & Convert.ToString(value), "PickingMethodCode")
-			End Set
-		End Property
 #End Region
 
 	End Class

@@ -14,7 +14,6 @@ Imports DorleZa.BusinessObjects.ReportDataFactory.QuoteAnalysisCriteriaArguments
 Imports DorleZa.BusinessObjects.ReportDataFactory.PackrunForwardContractReportCriteriaArguments
 Imports DorleZa.BusinessObjects.ReportDataFactory.FruitTypePackingSummaryReportCriteriaArguments
 Imports DorleZa.BusinessObjects.ReportDataFactory.PackingTypePackingSummaryReportCriteriaArguments
-Imports DorleZa.BusinessObjects.ReportDataFactory.ProductReportCriteriaArguments
 Imports DorleZa.BusinessObjects.ReportDataFactory.SalesSummaryReportCriteriaArguments
 
 Partial Public Class ReportDataFactory
@@ -179,7 +178,7 @@ Partial Public Class ReportDataFactory
         ''' name.
         ''' </summary>
         <DisplayName("Type")>
-        <Interfaces.RadPropertyKeyAttribute(ViewTableName, "Type")>
+        <Torvovia.Interfaces.RadPropertyKey(ViewTableName, "Type")>
         Public Property [Type](Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(ViewTableName, "Type", String.Empty)
@@ -338,7 +337,7 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property FromStartDateTime As Date
             Get
-                Return GetFilterValue(Of Date)(ViewTableName, "StartDateTime", GetFromParameterName("StartDateTime"), Interfaces.Constants.EmptyDateValue)
+                Return GetFilterValue(Of Date)(ViewTableName, "StartDateTime", GetFromParameterName("StartDateTime"), Torvovia.Interfaces.Constants.EmptyDateValue)
             End Get
             Set(value As Date)
                 SetFilter(ViewTableName, "StartDateTime", DbType.DateTime, value, ">=", "Start Date Time >= " & value.ToShortDateString, GetFromParameterName("StartDateTime"))
@@ -346,7 +345,7 @@ Partial Public Class ReportDataFactory
         End Property
         Public Property ToStartDateTime As Date
             Get
-                Return GetFilterValue(Of Date)(ViewTableName, "StartDateTime", GetToParameterName("StartDateTime"), Interfaces.Constants.EmptyDateValue)
+                Return GetFilterValue(Of Date)(ViewTableName, "StartDateTime", GetToParameterName("StartDateTime"), Torvovia.Interfaces.Constants.EmptyDateValue)
             End Get
             Set(value As Date)
                 SetFilter(ViewTableName, "StartDateTime", DbType.DateTime, value, "<=", "Start Date Time <= " & value.ToShortDateString, GetToParameterName("StartDateTime"))

@@ -1229,8 +1229,6 @@ Partial Public Class ReportDataFactory
         ''' <value></value>
         ''' <remarks>This summary criteria filters for a single Variety.</remarks>
         Public Sub SetVarietyId(ByVal value As Integer, ByVal description As String, Optional ByVal arithOperator As String = "=")
-            ' VarietyId is read-only, so this method is the only way shown here to set the Variety
-            ' filter.
             SetFilter(ViewTableName, "VarietyId", DbType.Int32, value, arithOperator, _
                 String.Format("Variety{0} {1}", arithOperator, description), "VarietyId")
         End Sub
@@ -1241,11 +1239,20 @@ Partial Public Class ReportDataFactory
         ''' <value></value>
         ''' <returns>An integer value identifying the Variety.</returns>
         ''' <remarks></remarks>
-        Public ReadOnly Property VarietyId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Overloads Property VarietyId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 'Get the current filter value.
                 Return GetFilterValue(Of Integer)(ViewTableName, "VarietyId", 0)
             End Get
+            Set(ByVal value As Integer)
+                ' Read the stored ids back through VarietyIds.
+                ' The operator is a property argument, so VarietyId(">=") = 12 filters with
+                ' ">=" and is described as "Variety >= 12". VarietyId, VarietyIds and
+                ' SetVarietyIds all write the VarietyId column, so they are alternative ways
+                ' to set one filter.
+                SetFilter(ViewTableName, "VarietyId", DbType.Int32, value,
+                arithOperator, "Variety " & arithOperator & " " & Convert.ToString(value), "VarietyId")
+            End Set
         End Property
 
 #End Region

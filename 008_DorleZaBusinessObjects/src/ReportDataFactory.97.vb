@@ -45,21 +45,6 @@ Partial Public Class ReportDataFactory
            '********'********'********'********'********'********'********'********'********'********'********'********
 
 
-           '********'********'********'********'********'********'********'********'********'********'********'********
-           Public Overloads WriteOnly Property VarietyId(Optional ByVal arithOperator As String = "=") As Integer
-               '********'********'********'********'********'********'********'********'********'********'********'********
-
-               Set(ByVal value As Integer)
-                   ' VarietyId can only be written; read the stored ids back through VarietyIds.
-                   ' The operator is a property argument, so VarietyId(">=") = 12 filters with
-                   ' ">=" and is described as "Variety >= 12". VarietyId, VarietyIds and
-                   ' SetVarietyIds all write the VarietyId column, so they are alternative ways
-                   ' to set one filter.
-                   SetFilter(ViewTableName, "VarietyId", DbType.Int32, value,
-                   arithOperator, "Variety " & arithOperator & " " & Convert.ToString(value), "VarietyId")
-               End Set
-
-           End Property
            ''' <summary>
            ''' Nothing is returned while mSysArgs is Nothing, so a control bound to this list must
            ''' accept a missing source. Otherwise a new Variety is built on every read and its

@@ -696,8 +696,7 @@ Partial Public Class ReportDataFactory
 #Region " Packrun Payment Run "
 
 		Public Sub SetPackrunPaymentRunId(ByVal value As Integer, ByVal description As String, Optional ByVal arithOperator As String = "=")
-			' The field is spelled "PackrunPaymentRunID" with capital ID. This method is the
-			' only way to set it here, because the matching property has no setter.
+			' The field is spelled "PackrunPaymentRunID" with capital ID.
 			Me.SetFilter(ViewTableName, "PackrunPaymentRunID", DbType.Int32, value, arithOperator, "Packrun Payment Run" & arithOperator & " " & description, "PackrunPaymentRunID")
 		End Sub
 
@@ -705,10 +704,16 @@ Partial Public Class ReportDataFactory
 		''' The arithOperator argument plays no part in the returned value. 0 is returned when
 		''' no filter is stored.
 		''' </summary>
-		Public ReadOnly Property PackrunPaymentRunId(Optional ByVal arithOperator As String = "=") As Integer
+		Public Property PackrunPaymentRunId(Optional ByVal arithOperator As String = "=") As Integer
 			Get
 				Return Me.GetFilterValue(Of Integer)(ViewTableName, "PackrunPaymentRunID", 0)
 			End Get
+			Set(value As Integer)
+			  ' The view name, the field name and the last argument must all stay equal to the
+			  ' FieldNames constant for this column. The calls use literals, so renaming a column means
+			  ' editing each place.
+			  SetFilter(ViewTableName, "PackrunPaymentRunID", DbType.Int32, value, arithOperator, "Packrun Payment Run " & arithOperator & " " & Convert.ToString(value), "PackrunPaymentRunID")
+			End Set
 		End Property
 
 #End Region

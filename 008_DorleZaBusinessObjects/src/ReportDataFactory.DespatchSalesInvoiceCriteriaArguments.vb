@@ -10,7 +10,7 @@ Partial Public Class ReportDataFactory
         ''' set with. An unset filter reads as an empty string. The attribute repeats the view and
         ''' field of the accessors, so change all three together.
         ''' </summary>
-        <CriteriaOperandProperty(ViewTableName, FieldNames.ProductSizeCode)> Public Property ProductSizeCode(Optional ByVal arithOperator As String = "=") As String
+        <RadPropertyKey(ViewTableName, FieldNames.ProductSizeCode)> Public Property ProductSizeCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(ViewTableName, FieldNames.ProductSizeCode, String.Empty)
             End Get
@@ -34,7 +34,7 @@ Partial Public Class ReportDataFactory
         ''' Like ProductSizeCode, an unset filter reads as an empty string, and arithOperator is
         ''' used only when setting.
         ''' </summary>
-        <CriteriaOperandProperty(ViewTableName, FieldNames.ProductSizeDescription)> Public Property ProductSizeDescription(Optional ByVal arithOperator As String = "=") As String
+        <RadPropertyKey(ViewTableName, FieldNames.ProductSizeDescription)> Public Property ProductSizeDescription(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(ViewTableName, FieldNames.ProductSizeDescription, String.Empty)
             End Get
@@ -46,7 +46,7 @@ Partial Public Class ReportDataFactory
         Public Sub SetHandlingUnitCode(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")
             Call SetFilter(ViewTableName, FieldNames.HandlingUnitCode, DbType.String, value, arithOperator, "Handling Unit Code" + arithOperator + " " + description, "HandlingUnitCode")
         End Sub
-        <CriteriaOperandProperty(ViewTableName, FieldNames.HandlingUnitCode)> Public Property HandlingUnitCode(Optional ByVal arithOperator As String = "=") As String
+        <RadPropertyKey(ViewTableName, FieldNames.HandlingUnitCode)> Public Property HandlingUnitCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(ViewTableName, FieldNames.HandlingUnitCode, String.Empty)
             End Get
@@ -58,7 +58,7 @@ Partial Public Class ReportDataFactory
         Public Sub SetHandlingUnitDescription(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")
             Call SetFilter(ViewTableName, FieldNames.HandlingUnitDescription, DbType.String, value, arithOperator, "Handling Unit Description" + arithOperator + " " + description, "HandlingUnitDescription")
         End Sub
-        <CriteriaOperandProperty(ViewTableName, FieldNames.HandlingUnitDescription)> Public Property HandlingUnitDescription(Optional ByVal arithOperator As String = "=") As String
+        <RadPropertyKey(ViewTableName, FieldNames.HandlingUnitDescription)> Public Property HandlingUnitDescription(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(ViewTableName, FieldNames.HandlingUnitDescription, String.Empty)
             End Get
@@ -70,7 +70,7 @@ Partial Public Class ReportDataFactory
         Public Sub SetPackTypeCode(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")
             Call SetFilter(ViewTableName, FieldNames.PackTypeCode, DbType.String, value, arithOperator, "Pack Type Code" + arithOperator + " " + description, "PackTypeCode")
         End Sub
-        <CriteriaOperandProperty(ViewTableName, FieldNames.PackTypeCode)> Public Property PackTypeCode(Optional ByVal arithOperator As String = "=") As String
+        <RadPropertyKey(ViewTableName, FieldNames.PackTypeCode)> Public Property PackTypeCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(ViewTableName, FieldNames.PackTypeCode, String.Empty)
             End Get
@@ -82,7 +82,7 @@ Partial Public Class ReportDataFactory
         Public Sub SetPackTypeDescription(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")
             Call SetFilter(ViewTableName, FieldNames.PackTypeDescription, DbType.String, value, arithOperator, "Pack Type Description" + arithOperator + " " + description, "PackTypeDescription")
         End Sub
-        <CriteriaOperandProperty(ViewTableName, FieldNames.PackTypeDescription)> Public Property PackTypeDescription(Optional ByVal arithOperator As String = "=") As String
+        <RadPropertyKey(ViewTableName, FieldNames.PackTypeDescription)> Public Property PackTypeDescription(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(ViewTableName, FieldNames.PackTypeDescription, String.Empty)
             End Get
@@ -102,7 +102,7 @@ Partial Public Class ReportDataFactory
         ''' Nothing converts to 0 for Integer. So an unset pallet count filter and a filter on 0
         ''' both read as 0, and this getter cannot tell them apart.
         ''' </summary>
-        <CriteriaOperandProperty(ViewTableName, FieldNames.PalletCount)> Public Property PalletCount(Optional ByVal arithOperator As String = "=") As Integer
+        <RadPropertyKey(ViewTableName, FieldNames.PalletCount)> Public Property PalletCount(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(ViewTableName, FieldNames.PalletCount, Nothing)
             End Get
@@ -118,7 +118,7 @@ Partial Public Class ReportDataFactory
         Public Sub SetChepDocketNumber(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")
             Call SetFilter(ViewTableName, FieldNames.ChepDocketNumber, DbType.String, value, arithOperator, "Chep Docket Number" + arithOperator + " " + description, "ChepDocketNumber")
         End Sub
-        <CriteriaOperandProperty(ViewTableName, FieldNames.ChepDocketNumber)> Public Property ChepDocketNumber(Optional ByVal arithOperator As String = "=") As String
+        <RadPropertyKey(ViewTableName, FieldNames.ChepDocketNumber)> Public Property ChepDocketNumber(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(ViewTableName, FieldNames.ChepDocketNumber, String.Empty)
             End Get

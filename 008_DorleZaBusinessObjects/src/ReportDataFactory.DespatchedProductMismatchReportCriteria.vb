@@ -29,7 +29,7 @@ Partial Public Class ReportDataFactory
         <RadPropertyKey("vw_DespatchedProductMismatchReport", "ProductId")>
         <UIHint("DDLProducts")>
         <RadListFilter(True, 0)>
-        Default Public Property ProductId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property ProductId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' Integer getters in this class return 0 when no filter is set, so an id of 0
                 ' cannot be told apart from no filter.
@@ -327,14 +327,19 @@ Partial Public Class ReportDataFactory
             Me.SetFilter(ViewTableName, "[Total Units]", DbType.Decimal, value, arithOperator, "[ Total  Units]" & arithOperator & " " & description, "TotalUnits")
         End Sub
         ''' <summary>
-        ''' The property is read-only, so SetTotalUnits is the only way to set this filter. Its
-        ''' value is sent as DbType.Decimal.
+        ''' SetTotalUnits also sets this filter, with a description. Its value is sent as
+        ''' DbType.Decimal.
         ''' </summary>
-        Public ReadOnly Property TotalUnits(Optional ByVal arithOperator As String = "=") As Decimal
+        Public Property TotalUnits(Optional ByVal arithOperator As String = "=") As Decimal
             Get
                 ' Returns zero when no filter is set.
                 Return Me.GetFilterValue(Of Decimal)(ViewTableName, "[Total Units]", Decimal.Zero)
             End Get
+            Set(ByVal value As Decimal)
+                ' The column name is bracketed because the view column holds a space; it matches
+                ' FieldNames.TotalUnits.
+                SetFilter(ViewTableName, "[Total Units]", DbType.Decimal, value, arithOperator, "[ Total  Units] " & arithOperator & " " & Convert.ToString(value), "TotalUnits")
+            End Set
         End Property
 
     End Class

@@ -90,7 +90,7 @@ Partial Public Class ReportDataFactory
         Public Sub SetPackrunCode(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")
             Call SetFilter(ViewTableName, "PackrunCode", DbType.String, value, arithOperator, "Packrun Code" + arithOperator + " " + description, "PackrunCode")
         End Sub
-        <CriteriaOperandProperty(ViewTableName, "PackrunCode")> Public Property PackrunCode(Optional ByVal arithOperator As String = "=") As String
+        <RadPropertyKey(ViewTableName, "PackrunCode")> Public Property PackrunCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(ViewTableName, "PackrunCode", String.Empty)
             End Get
@@ -111,7 +111,7 @@ Partial Public Class ReportDataFactory
         ''' property. When unset, the getter returns Nothing converted to Date, which is 1 January
         ''' 0001. It does not return Constants.EmptyDateValue as FromStartDate does.
         ''' </summary>
-        <CriteriaOperandProperty(ViewTableName, "StartDate")> Public Shadows Property StartDate(Optional ByVal arithOperator As String = "=") As Date
+        <RadPropertyKey(ViewTableName, "StartDate")> Public Shadows Property StartDate(Optional ByVal arithOperator As String = "=") As Date
             Get
                 Return GetFilterValue(Of Date)(ViewTableName, "StartDate", Nothing)
             End Get
@@ -181,7 +181,7 @@ Partial Public Class ReportDataFactory
         Public Sub SetEndDate(ByVal value As Date, ByVal description As String, Optional ByVal arithOperator As String = "=")
             Call SetFilter(ViewTableName, "[End Date]", DbType.DateTime, value, arithOperator, "[ End  Date]" + arithOperator + " " + description, "EndDate")
         End Sub
-        <CriteriaOperandProperty(ViewTableName, "[End Date]")> Public Shadows Property EndDate(Optional ByVal arithOperator As String = "=") As Date
+        <RadPropertyKey(ViewTableName, "[End Date]")> Public Shadows Property EndDate(Optional ByVal arithOperator As String = "=") As Date
             Get
                 Return GetFilterValue(Of Date)(ViewTableName, "[End Date]", Nothing)
             End Get
@@ -230,7 +230,7 @@ Partial Public Class ReportDataFactory
         Public Sub SetStartTime(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")
             Call SetFilter(ViewTableName, "[Start Time]", DbType.String, value, arithOperator, "[ Start  Time]" + arithOperator + " " + description, "StartTime")
         End Sub
-        <CriteriaOperandProperty(ViewTableName, "[Start Time]")> Public Shadows Property StartTime(Optional ByVal arithOperator As String = "=") As String
+        <RadPropertyKey(ViewTableName, "[Start Time]")> Public Shadows Property StartTime(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(ViewTableName, "[Start Time]", String.Empty)
             End Get
@@ -242,7 +242,7 @@ Partial Public Class ReportDataFactory
         Public Sub SetEndTime(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")
             Call SetFilter(ViewTableName, "[End Time]", DbType.String, value, arithOperator, "[ End  Time]" + arithOperator + " " + description, "EndTime")
         End Sub
-        <CriteriaOperandProperty(ViewTableName, "[End Time]")> Public Shadows Property EndTime(Optional ByVal arithOperator As String = "=") As String
+        <RadPropertyKey(ViewTableName, "[End Time]")> Public Shadows Property EndTime(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(ViewTableName, "[End Time]", String.Empty)
             End Get
@@ -258,7 +258,7 @@ Partial Public Class ReportDataFactory
         ''' An unset facility filter reads as 0, so it cannot be told apart from a filter on
         ''' FacilityId 0.
         ''' </summary>
-        <CriteriaOperandProperty(ViewTableName, "FacilityId")> Public Property FacilityId(Optional ByVal arithOperator As String = "=") As Integer
+        <RadPropertyKey(ViewTableName, "FacilityId")> Public Property FacilityId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(ViewTableName, "FacilityId", Nothing)
             End Get
@@ -327,7 +327,7 @@ Partial Public Class ReportDataFactory
         ''' The bracketed column name is used by every accessor of this field, while the last
         ''' argument is the bracket-free "FacilityCode".
         ''' </summary>
-        <CriteriaOperandProperty(ViewTableName, "[Facility Code]")> Public Property FacilityCode(Optional ByVal arithOperator As String = "=") As String
+        <RadPropertyKey(ViewTableName, "[Facility Code]")> Public Property FacilityCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(ViewTableName, "[Facility Code]", String.Empty)
             End Get
@@ -339,7 +339,7 @@ Partial Public Class ReportDataFactory
         Public Sub SetFacilityDescription(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")
             Call SetFilter(ViewTableName, "[Facility Description]", DbType.String, value, arithOperator, "[ Facility  Description]" + arithOperator + " " + description, "FacilityDescription")
         End Sub
-        <CriteriaOperandProperty(ViewTableName, "[Facility Description]")> Public Property FacilityDescription(Optional ByVal arithOperator As String = "=") As String
+        <RadPropertyKey(ViewTableName, "[Facility Description]")> Public Property FacilityDescription(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(ViewTableName, "[Facility Description]", String.Empty)
             End Get
@@ -355,7 +355,7 @@ Partial Public Class ReportDataFactory
         ''' An unset grader filter reads as 0, so it cannot be told apart from a filter on GraderId
         ''' 0.
         ''' </summary>
-        <CriteriaOperandProperty(ViewTableName, "GraderId")> Public Property GraderId(Optional ByVal arithOperator As String = "=") As Integer
+        <RadPropertyKey(ViewTableName, "GraderId")> Public Property GraderId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(ViewTableName, "GraderId", Nothing)
             End Get
@@ -408,7 +408,7 @@ Partial Public Class ReportDataFactory
         Public Sub SetGraderCode(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")
             Call SetFilter(ViewTableName, "GraderCode", DbType.String, value, arithOperator, "Grader Code" + arithOperator + " " + description, "GraderCode")
         End Sub
-        <CriteriaOperandProperty(ViewTableName, "GraderCode")> Public Property GraderCode(Optional ByVal arithOperator As String = "=") As String
+        <RadPropertyKey(ViewTableName, "GraderCode")> Public Property GraderCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(ViewTableName, "GraderCode", String.Empty)
             End Get
@@ -420,7 +420,7 @@ Partial Public Class ReportDataFactory
         Public Sub SetGraderDescription(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")
             Call SetFilter(ViewTableName, "GraderDescription", DbType.String, value, arithOperator, "Grader Description" + arithOperator + " " + description, "GraderDescription")
         End Sub
-        <CriteriaOperandProperty(ViewTableName, "GraderDescription")> Public Property GraderDescription(Optional ByVal arithOperator As String = "=") As String
+        <RadPropertyKey(ViewTableName, "GraderDescription")> Public Property GraderDescription(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(ViewTableName, "GraderDescription", String.Empty)
             End Get
@@ -433,13 +433,19 @@ Partial Public Class ReportDataFactory
             Call SetFilter(ViewTableName, "[Labour Cost]", DbType.Decimal, value, arithOperator, "[ Labour  Cost]" + arithOperator + " " + description, "LabourCost")
         End Sub
         ''' <summary>
-        ''' This property is read-only, and SetLabourCost is the only writer in this class. When
-        ''' unset it reads Decimal.Zero, the same as a filter on a cost of 0.
+        ''' SetLabourCost also writes this filter. When unset it reads Decimal.Zero, the same as a
+        ''' filter on a cost of 0.
         ''' </summary>
-        <CriteriaOperandProperty(ViewTableName, "[Labour Cost]")> Public ReadOnly Property LabourCost(Optional ByVal arithOperator As String = "=") As Decimal
+        <RadPropertyKey(ViewTableName, "[Labour Cost]")> Public Property LabourCost(Optional ByVal arithOperator As String = "=") As Decimal
             Get
                 Return GetFilterValue(Of Decimal)(ViewTableName, "[Labour Cost]", Decimal.Zero)
             End Get
+            Set(ByVal value As Decimal)
+                SetFilter(ViewTableName,
+                          FieldNames.LabourCost,
+                          DbType.Decimal,
+                          value, arithOperator, FieldNames.LabourCost & " " & arithOperator & " " & Convert.ToString(value), "LabourCost")
+            End Set
         End Property
 
     End Class

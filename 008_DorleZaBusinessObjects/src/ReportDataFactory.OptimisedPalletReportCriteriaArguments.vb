@@ -592,11 +592,15 @@ Partial Public Class ReportDataFactory
             SetFilter("", "SubVarietyId", DbType.Int32, value, arithOperator, "SubVariety " & arithOperator & " " & description, "SubVarietyId")
         End Sub
 
-        Public ReadOnly Property SubVarietyId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property SubVarietyId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' This returns 0 when no sub-variety filter is set.
                 Return GetFilterValue(Of Integer)("", "SubVarietyId", 0)
             End Get
+            Set(ByVal value As Integer)
+              Me.SetFilter(String.Empty, FieldNames.SubVarietyId, DbType.Int32, value, arithOperator,
+                           "SubVariety " & arithOperator & " " & Convert.ToString(value), FieldNames.SubVarietyId)
+            End Set
         End Property
     End Class
 

@@ -183,13 +183,15 @@ Implements IReportDataFactory
         End Sub
 
         ''' <summary>
-        ''' This property is read-only, so a planting filter can only be set through
-        ''' SetPlantingCode, which also requires a description.
+        ''' SetPlantingCode also sets a planting filter, with a description.
         ''' </summary>
-        Public ReadOnly Property PlantingCode(Optional ByVal arithOperator As String = "=") As String
+        Public Property PlantingCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(ViewTableName, "PlantingCode", String.Empty)
             End Get
+            Set(value As String)
+                SetFilter(ViewTableName, FieldNames.PlantingCode, DbType.AnsiString, value, arithOperator, "Planting Code " & arithOperator & " " & Convert.ToString(value), FieldNames.PlantingCode)
+            End Set
         End Property
 
 #End Region

@@ -5,15 +5,6 @@ Partial Public Class ReportDataFactory
   Partial Public Class PalletReportCriteriaArguments
     Inherits FilterArguments
 
-    ''' <summary>
-    ''' Write-only, so the supplier code filter can be set but not read back through this class.
-    ''' </summary>
-    Public WriteOnly Property PackSupplierCode(Optional arithOperator As String = "=") As String
-      Set(value As String)
-        SetFilter(ViewTableName, "PackSupplierCode", DbType.String, value, arithOperator, $"Pack Supplier Code {arithOperator} {System.Convert.ToString(value)}", "PackSupplierCode")
-      End Set
-    End Property
-
     Public Sub SetPackSupplierDescription(value As String, description As String, Optional arithOperator As String = "=")
       ' The description text, not the value, appears in the readable filter, joined to the
       ' operator without a space.

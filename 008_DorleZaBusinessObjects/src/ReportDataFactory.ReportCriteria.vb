@@ -634,15 +634,6 @@ Partial Public Class ReportDataFactory
         Public Sub SetCustomerDescription(value As String, description As String, Optional arithOperator As String = "=")
             MyBase.SetFilter(ViewTableName, "CustomerDescription", DbType.String, value, arithOperator, "Customer Description" + arithOperator + " " + description, NameOf(CustomerDescription))
         End Sub
-        Public Property CustomerDescription(Optional ByVal arithOperator As String = "=") As String
-            Get
-                ' Returns String.Empty when no customer filter is stored.
-                Return MyBase.GetFilterValue(Of String)(ViewTableName, "CustomerDescription", String.Empty)
-            End Get
-            Set(value As String)
-                MyBase.SetFilter(ViewTableName, "CustomerDescription", DbType.String, value, arithOperator, "Customer Description " + arithOperator + " " + Convert.ToString(value), NameOf(CustomerDescription))
-            End Set
-        End Property
 
 
     End Class

@@ -232,16 +232,5 @@ Partial Public Class ReportDataFactory
                                  Optional arithOperator As String = "=")
             SetFilter(ViewTableName, "SupplierId", DbType.Int32, value, arithOperator, "Supplier" & arithOperator & " " & description, "SupplierId")
         End Sub
-        ''' <summary>
-        ''' Returns 0 both when unset and when set to 0. The getter does not use arithOperator.
-        ''' </summary>
-        Public Property SupplierId(Optional arithOperator As String = "=") As Integer
-            Get
-                Return GetFilterValue(Of Integer)(ViewTableName, "SupplierId", 0)
-            End Get
-            Set(value As Integer)
-                SetFilter(ViewTableName, "SupplierId", DbType.Int32, value, arithOperator, "Supplier " & arithOperator & " " & Convert.ToString(value), "SupplierId")
-            End Set
-        End Property
     End Class
 End Class

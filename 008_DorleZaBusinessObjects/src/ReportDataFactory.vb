@@ -43,14 +43,6 @@ Partial Public Class ReportDataFactory
         Torvovia.Core.ReportDataFactory.SetDynamicFilterParameterValue(sender, e)
     End Sub
 
-    ''' <summary>
-    ''' Each report has its own criteria type, so the overloads of each report's data source
-    ''' methods take different argument types, even though the classes add no members.
-    ''' </summary>
-    Public Class InwardsPalletListReportCriteriaArguments
-        Inherits ReportCriteriaArguments
-    End Class
-
     Public Shared Function GetInwardsPalletListReportDataSourceByColumn(ByVal sysArgs As ISystemArguments, ByVal columnName As String, Optional ByVal addItem As Torvovia.Interfaces.Constants.addItemIndex = Torvovia.Interfaces.Constants.addItemIndex.none) As DataTable
         ' Distinct values of one view column for a filter pick-list. The name is
         ' bracket-quoted with ] doubled so that names with spaces or brackets still work, for
@@ -94,11 +86,6 @@ Partial Public Class ReportDataFactory
     End Function
 
 
-    Public Class DespatchReportCriteriaArguments
-        Inherits ReportCriteriaArguments
-
-    End Class
-
     Public Shared Function GetDespatchReportDataSourceByColumn(ByVal sysArgs As ISystemArguments, ByVal columnName As String, Optional ByVal addItem As Torvovia.Interfaces.Constants.addItemIndex = Torvovia.Interfaces.Constants.addItemIndex.none) As DataTable
         ' Same distinct-value query as the inwards pallet list, over vw_DespatchDetailsReport,
         ' and only String columns get addItem.
@@ -119,11 +106,6 @@ Partial Public Class ReportDataFactory
     End Function
 
 
-    Public Class InventorySummaryCriteriaArguments
-        Inherits ReportCriteriaArguments
-
-    End Class
-
     Public Shared Function GetInventorySummaryDataSourceByColumn(ByVal sysArgs As ISystemArguments, ByVal columnName As String, Optional ByVal addItem As Torvovia.Interfaces.Constants.addItemIndex = Torvovia.Interfaces.Constants.addItemIndex.none) As DataTable
         Dim sql = "SELECT [" & columnName.Replace("]", "]]") & "] FROM vw_InventorySummaryReport GROUP BY [" & columnName.Replace("]", "]]") & "] ORDER BY [" & columnName.Replace("]", "]]") & "]"
         Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql, Nothing)
@@ -141,11 +123,6 @@ Partial Public Class ReportDataFactory
         Return GetInventorySummaryDataSource(sysArgs, Nothing, args)
     End Function
 
-
-    Public Class DespatchedProductMismatchReportCriteriaArguments
-        Inherits ReportCriteriaArguments
-
-    End Class
 
     Public Shared Function GetDespatchedProductMismatchReportDataSourceByColumn(ByVal sysArgs As ISystemArguments, ByVal columnName As String, Optional ByVal addItem As Torvovia.Interfaces.Constants.addItemIndex = Torvovia.Interfaces.Constants.addItemIndex.none) As DataTable
         ' Column names with spaces, such as Total Packs, must be passed without brackets,
@@ -180,11 +157,6 @@ Partial Public Class ReportDataFactory
 
     End Function
 
-
-    Public Class OrderMarshallingReportCriteriaArguments
-        Inherits ReportCriteriaArguments
-
-    End Class
 
     Public Shared Function GetOrderMarshallingReportDataSourceByColumn(ByVal sysArgs As ISystemArguments, ByVal columnName As String, Optional ByVal addItem As Torvovia.Interfaces.Constants.addItemIndex = Torvovia.Interfaces.Constants.addItemIndex.none) As DataTable
         Dim sql = "SELECT [" & columnName.Replace("]", "]]") & "] FROM vw_OrderMarshallingReport GROUP BY [" & columnName.Replace("]", "]]") & "] ORDER BY [" & columnName.Replace("]", "]]") & "]"
@@ -236,11 +208,6 @@ Partial Public Class ReportDataFactory
     End Function
 
 
-    Public Class PackagingSummaryCriteriaArguments
-        Inherits ReportCriteriaArguments
-
-    End Class
-
     Public Shared Function GetPackagingSummaryDataSourceByColumn(ByVal sysArgs As ISystemArguments, ByVal columnName As String, Optional ByVal addItem As Torvovia.Interfaces.Constants.addItemIndex = Torvovia.Interfaces.Constants.addItemIndex.none) As DataTable
         Dim sql = "SELECT [" & columnName.Replace("]", "]]") & "] FROM vw_PackagingSummary GROUP BY [" & columnName.Replace("]", "]]") & "] ORDER BY [" & columnName.Replace("]", "]]") & "]"
         Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql, Nothing)
@@ -282,11 +249,6 @@ Partial Public Class ReportDataFactory
     End Function
 
 
-    Public Class InvoiceSummaryReportCriteriaArguments
-        Inherits ReportCriteriaArguments
-
-    End Class
-
     Public Shared Function GetInvoiceSummaryReportDataSourceByColumn(ByVal sysArgs As ISystemArguments, ByVal columnName As String, Optional ByVal addItem As Torvovia.Interfaces.Constants.addItemIndex = Torvovia.Interfaces.Constants.addItemIndex.none) As DataTable
         Dim sql = "SELECT [" & columnName.Replace("]", "]]") & "] FROM vw_InvoiceSummaryReportFromInvoiceObject GROUP BY [" & columnName.Replace("]", "]]") & "] ORDER BY [" & columnName.Replace("]", "]]") & "]"
         Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql, Nothing)
@@ -303,11 +265,6 @@ Partial Public Class ReportDataFactory
         Return GetInvoiceSummaryReportDataSource(sysArgs, Nothing, args)
     End Function
 
-
-    Public Class InwardsReceiptReportCriteriaArguments
-        Inherits ReportCriteriaArguments
-
-    End Class
 
     Public Shared Function GetInwardsReceiptReportDataSourceByColumn(ByVal sysArgs As ISystemArguments, ByVal columnName As String, Optional ByVal addItem As Torvovia.Interfaces.Constants.addItemIndex = Torvovia.Interfaces.Constants.addItemIndex.none) As DataTable
         Dim sql = "SELECT [" & columnName.Replace("]", "]]") & "] FROM vw_InwardsReceiptReport GROUP BY [" & columnName.Replace("]", "]]") & "] ORDER BY [" & columnName.Replace("]", "]]") & "]"
@@ -329,11 +286,6 @@ Partial Public Class ReportDataFactory
     End Function
 
 
-    Public Class StockTakeCriteriaArguments
-        Inherits ReportCriteriaArguments
-
-    End Class
-
     Public Shared Function GetStockTakeDataSourceByColumn(ByVal sysArgs As ISystemArguments, ByVal columnName As String, Optional ByVal addItem As Torvovia.Interfaces.Constants.addItemIndex = Torvovia.Interfaces.Constants.addItemIndex.none) As DataTable
         Dim sql = "SELECT [" & columnName.Replace("]", "]]") & "] FROM vw_StockTakeView GROUP BY [" & columnName.Replace("]", "]]") & "] ORDER BY [" & columnName.Replace("]", "]]") & "]"
         Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql, Nothing)
@@ -350,11 +302,6 @@ Partial Public Class ReportDataFactory
         Return GetStockTakeDataSource(sysArgs, Nothing, args)
     End Function
 
-
-    Public Class ContractInvoiceSummaryCriteriaArguments
-        Inherits ReportCriteriaArguments
-
-    End Class
 
 
     Public Shared Function GetContractInvoiceSummaryDataSourceByColumn(ByVal sysArgs As ISystemArguments, ByVal columnName As String, Optional ByVal addItem As Torvovia.Interfaces.Constants.addItemIndex = Torvovia.Interfaces.Constants.addItemIndex.none) As DataTable
@@ -386,10 +333,6 @@ Partial Public Class ReportDataFactory
             Return ExecuteDataTable(sysArgs, transaction, cmd)
         End Using
     End Function
-
-    Public Class PackrunReportCriteriaArguments
-        Inherits ReportCriteriaArguments
-    End Class
 
     Public Shared Function GetPackrunReportDataSourceByColumn(ByVal sysArgs As ISystemArguments, ByVal columnName As String, Optional ByVal addItem As Torvovia.Interfaces.Constants.addItemIndex = Torvovia.Interfaces.Constants.addItemIndex.none) As DataTable
         Dim sql = "SELECT [" & columnName.Replace("]", "]]") & "] FROM vw_PackrunReport GROUP BY [" & columnName.Replace("]", "]]") & "] ORDER BY [" & columnName.Replace("]", "]]") & "]"
@@ -469,11 +412,6 @@ Partial Public Class ReportDataFactory
     End Function
 
 
-    Public Class PaymentSummaryReportCriteriaArguments
-        Inherits ReportCriteriaArguments
-
-    End Class
-
     Public Shared Function GetPaymentSummaryReportDataSourceByColumn(ByVal sysArgs As ISystemArguments, ByVal columnName As String, Optional ByVal addItem As Torvovia.Interfaces.Constants.addItemIndex = Torvovia.Interfaces.Constants.addItemIndex.none) As DataTable
         Dim sql = "SELECT [" & columnName.Replace("]", "]]") & "] FROM vw_PaymentSummaryReport GROUP BY [" & columnName.Replace("]", "]]") & "] ORDER BY [" & columnName.Replace("]", "]]") & "]"
         Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql, Nothing)
@@ -490,11 +428,6 @@ Partial Public Class ReportDataFactory
         Return GetPaymentSummaryReportDataSource(sysArgs, Nothing, args)
     End Function
 
-
-    Public Class InternalSalesReportCriteriaArguments
-        Inherits ReportCriteriaArguments
-
-    End Class
 
     Public Shared Function GetInternalSalesReportDataSourceByColumn(ByVal sysArgs As ISystemArguments, ByVal columnName As String, Optional ByVal addItem As Torvovia.Interfaces.Constants.addItemIndex = Torvovia.Interfaces.Constants.addItemIndex.none) As DataTable
         Dim sql = "SELECT [" & columnName.Replace("]", "]]") & "] FROM vw_InternalSalesReport GROUP BY [" & columnName.Replace("]", "]]") & "] ORDER BY [" & columnName.Replace("]", "]]") & "]"
@@ -540,11 +473,6 @@ Partial Public Class ReportDataFactory
             Return ExecuteDataTable(sysArgs, transaction, cmd)
         End Using
     End Function
-
-    Public Class SupplierDeductionsSummaryCriteriaArguments
-        Inherits ReportCriteriaArguments
-
-    End Class
 
     Public Shared Function GetSupplierDeductionsSummaryDataSourceByColumn(ByVal sysArgs As ISystemArguments, ByVal columnName As String, Optional ByVal addItem As Torvovia.Interfaces.Constants.addItemIndex = Torvovia.Interfaces.Constants.addItemIndex.none) As DataTable
         Dim sql = "SELECT [" & columnName.Replace("]", "]]") & "] FROM vw_GrowerDeductionsSummary GROUP BY [" & columnName.Replace("]", "]]") & "] ORDER BY [" & columnName.Replace("]", "]]") & "]"

@@ -203,7 +203,7 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         <DisplayName("Packrun")>
         <RadPropertyKey(ViewTableName, "PackrunId")>
-        Default Public Property PackrunId(Optional arithOperator As String = "=") As Integer
+        Public Property PackrunId(Optional arithOperator As String = "=") As Integer
             Get
                 Return Me.GetFilterValue(ViewTableName, "PackrunId", 0)
             End Get

@@ -5,17 +5,6 @@ Partial Public Class ReportDataFactory
         Inherits Torvovia.Core.FilterArguments
 
         ''' <summary>
-        ''' Write-only: there is no getter for ProduceCode, unlike ProduceDescription.
-        ''' </summary>
-        Public WriteOnly Property ProduceCode(Optional ByVal arithOperator As String = "=") As String
-            Set(value As String)
-                ' The operator goes into both the filter and the text. ProduceCode(">=") = "A1"
-                ' gives "Produce Code >= A1", and a Nothing value shows as nothing after the
-                ' operator.
-                SetFilter(ViewTableName, "ProduceCode", DbType.String, value, arithOperator, "Produce Code " & arithOperator & " " & Convert.ToString(value), "ProduceCode")
-            End Set
-        End Property
-        ''' <summary>
         ''' value is what gets filtered, while description is only shown. This lets a caller filter
         ''' on a code and display its name instead.
         ''' </summary>
@@ -589,12 +578,17 @@ Partial Public Class ReportDataFactory
             SetFilter(ViewTableName, "LocationRoomCode", DbType.String, value, arithOperator, "Location Room Code" & arithOperator & " " & description, "LocationRoomCode")
         End Sub
         ''' <summary>
-        ''' Read-only: the only way to set this filter here is SetLocationRoomCode.
+        ''' SetLocationRoomCode also sets this filter.
         ''' </summary>
-        Public ReadOnly Property LocationRoomCode(Optional ByVal arithOperator As String = "=") As String
+        Public Property LocationRoomCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(ViewTableName, "LocationRoomCode", String.Empty)
             End Get
+            Set(ByVal value As String)
+                ' The description uses the raw value. The "&" operator treats Nothing as an empty
+                ' string, so a Nothing value gives "Location Room Code = ".
+                SetFilter(ViewTableName, "LocationRoomCode", DbType.String, value, [arithOperator], "Location Room Code " & [arithOperator] & " " & System.Convert.ToString(value), "LocationRoomCode")
+            End Set
         End Property
 
 

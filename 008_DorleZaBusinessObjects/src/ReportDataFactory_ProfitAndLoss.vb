@@ -78,15 +78,6 @@ Partial Public Class ReportDataFactory
 
         End Class
         ''' <summary>
-        ''' Write-only, so this filter cannot be read back through this class. The setter keys it by
-        ''' FieldNames.GradeDescription, which any reader elsewhere must match.
-        ''' </summary>
-        Public WriteOnly Property GradeDescription(Optional arithOperator As String = "=") As String
-            Set(value As String)
-                MyBase.SetFilter(ViewTableName, FieldNames.GradeDescription, DbType.AnsiString, value, arithOperator, "[ Grade  Description] " & arithOperator & " " & Convert.ToString(value), "GradeDescription")
-            End Set
-        End Property
-        ''' <summary>
         ''' The value is the Int32 id filtered on, and description is caller text shown after the
         ''' operator. No space separates the label from the operator here, unlike the property
         ''' setter. For example, SetHandlingUnitId(12, "Pallet", "&gt;=") describes itself as

@@ -486,7 +486,7 @@ Public Class ReworkResult : Inherits BaseBusinessClass
     ''' <param name="optionalArgument">Variant - Nothing is acceptable if data is not needed.</param>
     ''' <returns>Returns the save checked list results.</returns>
     Public Overrides Function SaveCheckedListData _
-    (ByVal datObject As IDataObject, _
+    (ByVal datObject As Torvovia.Interfaces.IDataObject, _
         ByVal parentObjectTypeName As String, _
         ByVal parentId As Object, _
         ByVal checkedValues() As Object, _

@@ -423,7 +423,7 @@ Public Class ReworkRunReportFormat : Inherits BaseBusinessClass
         '============
         MyBase.New()
     End Sub
-    Public Overloads Sub New(ByVal sysArgs As Torvovia.Interfaces.ISystemArguments)
+    Public Sub New(ByVal sysArgs As Torvovia.Interfaces.ISystemArguments)
         '============================================================================
         MyBase.New(sysArgs)
     End Sub
@@ -433,7 +433,7 @@ Public Class ReworkRunReportFormat : Inherits BaseBusinessClass
         MyBase.New(transaction)
     End Sub
 
-    Public Overloads Sub New(ByVal sysArgs As Torvovia.Interfaces.ISystemArguments, ByVal transaction As System.Data.Common.DbTransaction)
+    Public Sub New(ByVal sysArgs As Torvovia.Interfaces.ISystemArguments, ByVal transaction As System.Data.Common.DbTransaction)
         '===============================================================================================================================
 
         MyBase.New(sysArgs, transaction)
@@ -938,7 +938,7 @@ Public Class ReworkRunReportFormat : Inherits BaseBusinessClass
 
 #Region " Fetches return IEnumerable or List(Of obj) or DataTable of reworkRunReportFormats"
 
-    Public Function ReworkRunReportFormats() As System.Linq.IQueryable(Of ReworkRunReportFormat)
+    Public Overloads Function ReworkRunReportFormats() As System.Linq.IQueryable(Of ReworkRunReportFormat)
         '========================================================================================
         Return ReworkRunReportFormats(New FilterArguments)
     End Function
@@ -1123,7 +1123,7 @@ Public Class ReworkRunReportFormat : Inherits BaseBusinessClass
         End Select
     End Function
 
-    Public Function ListAsReworkRunReportFormats() As List(Of ReworkRunReportFormat)
+    Public Overloads Function ListAsReworkRunReportFormats() As List(Of ReworkRunReportFormat)
         '============================================================================================
         Return ListAsReworkRunReportFormats(Nothing)
     End Function

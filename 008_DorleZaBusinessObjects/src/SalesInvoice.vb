@@ -716,12 +716,12 @@ Public Class SalesInvoice
         ' command from any other provider throws here.
         Dim param As System.Data.SqlClient.SqlParameter = CType(myDbCommand, System.Data.SqlClient.SqlCommand).Parameters.Add("@ConcurTimeStamp", SqlDbType.Binary, 14)
         If bIsInsert Then 'Insert
-            param.Direction = Data.ParameterDirection.Output
+            param.Direction = Global.System.Data.ParameterDirection.Output
         Else
-            param.Direction = Data.ParameterDirection.InputOutput
+            param.Direction = Global.System.Data.ParameterDirection.InputOutput
             param.Value = ConcurTimeStamp
         End If
-        myDb.AddOutParameter(myDbCommand, "ReturnId", Data.DbType.Int32, 4)
+        myDb.AddOutParameter(myDbCommand, "ReturnId", Global.System.Data.DbType.Int32, 4)
     End Sub
 
     Public Overrides Function ValidateRecord() As System.Collections.Generic.List(Of Torvovia.Interfaces.IValidateRecordResult)

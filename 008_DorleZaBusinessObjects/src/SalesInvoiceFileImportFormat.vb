@@ -10,7 +10,7 @@ Imports System.IO
 Imports Microsoft.Practices.EnterpriseLibrary.Data
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 Imports System.Runtime.Serialization
 Imports System.ComponentModel
 Imports System.ComponentModel.DataAnnotations

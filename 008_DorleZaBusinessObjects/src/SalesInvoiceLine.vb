@@ -530,11 +530,11 @@ Public Overrides Function SaveRecord(ByVal broadCastEvents As Boolean) As IMetho
 		eAction = IObjectEvents.zalbeRexAction.Edited
 	End If
 
-	' Windows and TabletPC clients hand the save to DalvaVanProvider and return at once.
+	' WCF and TabletPC clients hand the save to DalvaVanProvider and return at once.
 	' Validation, SQL and the audit below run only for other client types. The same split
 	' appears in every method that checks ClientType.
 	Select Case mSysArgs.ClientType
-		Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.TabletPC
+		Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.TabletPC
 			Dim istr As New MethodResult
 			If mSysArgs.DalvaVanProvider.SaveRecordData(Me, istr.ErrorMessage) Then
 				If broadCastEvents Then Broadcast(eAction, Me.ID)
@@ -623,7 +623,7 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
 	Dim i As Integer
 	'Calls the Provider's SaveCheckedListData Method
 	Select Case mSysArgs.ClientType
-		Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.TabletPC
+		Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.TabletPC
 			Dim istr As New MethodResult
 			If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, istr.ErrorMessage) Then
 				istr.Result = IMethodResult.MethodResultStatus.EditOK
@@ -824,7 +824,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
 	Dim datastr As IMethodResult
 
 	Select Case mSysArgs.ClientType
-		Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.TabletPC
+		Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.TabletPC
 			datastr = New MethodResult
 			If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, datastr.ErrorMessage) Then
 				If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Removed, Me.ID)
@@ -901,7 +901,7 @@ Public Overrides Function DeleteRecordOK(ByVal value As Object, ByVal ignoreWarn
 	Dim istr As New MethodResult(IMethodResult.MethodResultStatus.BadData)
 
 	Select Case mSysArgs.ClientType
-		Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.TabletPC
+		Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.TabletPC
 			If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, istr.ErrorMessage, istr.WarningMessage, ignoreWarnings) Then
 				istr.Result = IMethodResult.MethodResultStatus.EditOK
 			Else
@@ -1080,7 +1080,7 @@ End Function
 Public Overrides Function ListAsDataTable(ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As DataTable
 
 	Select Case mSysArgs.ClientType
-		Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.TabletPC
+		Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.TabletPC
 			Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
 	End Select
 
@@ -1225,7 +1225,7 @@ Public Overrides Function FetchDataSet(ByVal fetchName As String, ByVal filterAr
 
 	' For other client types no named data set is defined, so every fetchName throws.
 	Select Case mSysArgs.ClientType
-		Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.TabletPC
+		Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.TabletPC
 			Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
 	End Select
 
@@ -1240,7 +1240,7 @@ End Function
 Public Overrides Function PerformGenericOperation(ByVal methodName As String, szData As String, ByRef errmsg As String) As Boolean
 
 	Select Case mSysArgs.ClientType
-		Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.TabletPC
+		Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.TabletPC
 			Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
 	End Select
 
@@ -1258,7 +1258,7 @@ End Function
 Public Overrides Function PerformGenericOperation(ByVal fetchName As String, ByVal dsData As DataSet, ByRef errMsg As String) As Boolean
 
 	Select Case mSysArgs.ClientType
-		Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.TabletPC
+		Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.TabletPC
 			Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
 	End Select
 

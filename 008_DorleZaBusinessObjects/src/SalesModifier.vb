@@ -9,7 +9,7 @@ Imports DorleZa.BusinessObjects.SalesModifier
 Imports DorleZa.Interfaces
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 
 ''' <summary>
 ''' Data object for one row of [dbo].[SalesModifier], held in mDataRow. For the ClientServer and

@@ -881,7 +881,7 @@ Public Class SeedBatch
 
 
     ''' <summary>
-    ''' For Windows and Web client types the whole save goes to DalvaVanProvider. The local
+    ''' For WCF and Web client types the whole save goes to DalvaVanProvider. The local
     ''' validation, timestamp check and SQL below then never run, and broadcasting depends only on
     ''' the provider's result.
     ''' </summary>
@@ -895,7 +895,7 @@ Public Class SeedBatch
         ' Use the data provider if it's set
         ' This allows custom data classes to be created and interchanged
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
                 Dim myResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveRecordData(Me, myResult.ErrorMessage) Then
                     If broadCastEvents Then Me.Broadcast(Action, ID())
@@ -989,7 +989,7 @@ Public Class SeedBatch
 
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
 
                 Dim myResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName,
@@ -1272,10 +1272,10 @@ Public Class SeedBatch
         If value.Equals(0) Then
             Return New MethodResult(IMethodResult.MethodResultStatus.Fail, "Unable to delete " & Me.ClassNameAsWords & " & record where SeedBatchId has not been specified.")
         End If
-        ' Windows and Web client types hand the delete, its checks and its broadcast to
+        ' WCF and Web client types hand the delete, its checks and its broadcast to
         ' DalvaVanProvider, and EnforceDelete is passed through.
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
 
                 Dim myResult As New MethodResult
 
@@ -1350,7 +1350,7 @@ Public Class SeedBatch
         Dim myResults As New MethodResult(IMethodResult.MethodResultStatus.Fail)
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
 
                 If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, myResults.ErrorMessage, myResults.WarningMessage, ignoreWarnings) Then
                     myResults.Result = IMethodResult.MethodResultStatus.Complete
@@ -1585,10 +1585,10 @@ Public Class SeedBatch
         ' LIST_SQL
         ' LIST_SQL_ORDER_BY
         Dim sSQL1, sSQL2, sSQL3, sSQL4 As String
-        ' For Windows and Web client types the list comes entirely from DalvaVanProvider, and the
+        ' For WCF and Web client types the list comes entirely from DalvaVanProvider, and the
         ' SQL below is not used.
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
 
                 Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
 
@@ -1738,14 +1738,14 @@ Public Class SeedBatch
         Return FetchList(filterArgs, sSQL1, sSQL4, orderBySql, sSQL2)
     End Function
     ''' <summary>
-    ''' No fetch names are defined locally, so outside the Windows and Web client types every call
+    ''' No fetch names are defined locally, so outside the WCF and Web client types every call
     ''' throws NotImplementedException.
     ''' </summary>
     Public Overrides Function FetchDataSet(fetchName As String, filterArgs As IFilterArguments) As DataSet
 
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
 
                 Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
 
@@ -1767,7 +1767,7 @@ Public Class SeedBatch
 
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
 
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errMsg)
 
@@ -1790,7 +1790,7 @@ Public Class SeedBatch
 
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Web
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Web
 
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
 

@@ -1,5 +1,5 @@
 Imports DorleZa.Interfaces
-Imports DorleZa.Interfaces.IHardwarePeripheralCommsHandler
+Imports DataReceivedEventArgs = DorleZa.Interfaces.IHardwarePeripheralCommsHandler.DataReceivedEventArgs
 Imports System.Diagnostics.CodeAnalysis
 Imports OpenNETCF.IO.Serial
 Imports System.Net.Sockets
@@ -13,7 +13,7 @@ Public Class SerialCommsHandler
 
 #Region " Variables "
 
-  Private WithEvents mSerialPort As Port
+  Private WithEvents mSerialPort As OpenNETCF.IO.Serial.Port
 
 #End Region
 
@@ -34,7 +34,7 @@ Public Class SerialCommsHandler
       settings.ByteSize = Config.ByteSize
       settings.Parity = Config.Parity
       If mSerialPort Is Nothing Then
-        mSerialPort = New Port(Config.ComPort, settings)
+        mSerialPort = New OpenNETCF.IO.Serial.Port(Config.ComPort, settings)
       Else
         Dim wasOpen As Boolean = mSerialPort.IsOpen
         If mSerialPort.IsOpen Then
@@ -57,7 +57,7 @@ Public Class SerialCommsHandler
 
   End Function
   Public Property Config As Interfaces.IHardwarePeripheralCommsHandler.ConnectionSettings _
-    Implements IHardwarePeripheralCommsHandler.ConnectionSettings
+    Implements IHardwarePeripheralCommsHandler.Config
 
 #End Region
 

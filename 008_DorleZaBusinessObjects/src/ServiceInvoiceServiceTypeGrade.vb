@@ -5,8 +5,8 @@ Imports System.ComponentModel.DataAnnotations
 Imports Microsoft.Practices.EnterpriseLibrary.Data
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
-Imports Torvovia.Interfaces.IObjectEvents
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
+Imports zalbeRexAction = Torvovia.Interfaces.IObjectEvents.zalbeRexAction
 Imports DorleZa.Models
 
 <DataContract()> _

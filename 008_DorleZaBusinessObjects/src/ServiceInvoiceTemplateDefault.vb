@@ -8,7 +8,7 @@ Imports System.Data.Common
 Imports Microsoft.Practices.EnterpriseLibrary.Data
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IObjectEvents
+Imports zalbeRexAction = Torvovia.Interfaces.IObjectEvents.zalbeRexAction
 Imports System.Linq
 Imports System.Data.SqlClient
 

@@ -692,10 +692,10 @@ Public Class ServiceInvoiceTemplateLine
             action = IObjectEvents.zalbeRexAction.Update
         End If
 
-        ' Windows and Console clients save through mSysArgs.DalvaVanProvider. Validation, the
+        ' WCF and Console clients save through mSysArgs.DalvaVanProvider. Validation, the
         ' concurrency check and auditing below then run only for other client types.
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Console
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Console
                 result = New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveRecordData(Me, result.ErrorMessage) Then
                     If broadCastEvents Then Broadcast(action, ID)
@@ -774,7 +774,7 @@ Public Class ServiceInvoiceTemplateLine
         Dim filterArgs As FilterArguments
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Console
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Console
                 result = New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, result.ErrorMessage) Then
                     result.Result = IMethodResult.MethodResultStatus.Successful
@@ -985,10 +985,10 @@ Public Class ServiceInvoiceTemplateLine
             Return New MethodResult(IMethodResult.MethodResultStatus.Failed, "Unable to delete " & ClassNameAsWords & " & record where ServiceInvoiceTemplateLineId has not been specified.")
         End If
 
-        ' Windows and Console clients hand the work to mSysArgs.DalvaVanProvider and return. The
+        ' WCF and Console clients hand the work to mSysArgs.DalvaVanProvider and return. The
         ' code below runs only for other client types.
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Console
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Console
                 result = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
@@ -1054,7 +1054,7 @@ Public Class ServiceInvoiceTemplateLine
         Dim result = New MethodResult(IMethodResult.MethodResultStatus.Failed)
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Console
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Console
                 If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, result.ErrorMessage, result.WarningMessage, ignoreWarnings) Then
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -1251,14 +1251,14 @@ Public Class ServiceInvoiceTemplateLine
         Dim listSqlGroupBy As String
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Console
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Console
                 Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
         End Select
 
         'last select the cases which are different for this object type
         Select Case filterArgs.OptionalStringArgument
             ' Only the empty OptionalStringArgument is supported. Any other value throws
-            ' SystemException, but only after Windows and Console clients have already returned
+            ' SystemException, but only after WCF and Console clients have already returned
             ' above.
             Case ""
                 'cases list all Service Invoice Template Line
@@ -1416,7 +1416,7 @@ Public Class ServiceInvoiceTemplateLine
     Public Overrides Function FetchDataSet(ByVal fetchName As String, ByVal filterArgs As IFilterArguments) As System.Data.DataSet
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Console
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Console
                 Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
         End Select
 
@@ -1434,7 +1434,7 @@ Public Class ServiceInvoiceTemplateLine
 #Region " PerformGenericOperation "
     Public Overrides Function PerformGenericOperation(ByVal methodName As String, ByVal szData As String, ByRef errmsg As String) As Boolean
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Console
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Console
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
         End Select
 
@@ -1452,7 +1452,7 @@ Public Class ServiceInvoiceTemplateLine
 
     Public Overrides Function PerformGenericOperation(ByVal fetchName As String, ByVal dsData As DataSet, ByRef errMsg As String) As Boolean
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Windows, ISystemArguments.ClientTypeIndex.Console
+            Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Console
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
         End Select
 

@@ -1504,7 +1504,7 @@ Public Class ServiceInvoiceType
     ''' Unlike the one-argument overload, this adds no Id &gt; -1 filter. Ids are removed only
     ''' through excludeSystemDefaults.
     ''' </summary>
-    Public Function FetchListForComboControl(ByVal filterArgs As IFilterArguments, excludeSystemDefaults As Boolean) As System.Data.DataTable
+    Public Overloads Function FetchListForComboControl(ByVal filterArgs As IFilterArguments, excludeSystemDefaults As Boolean) As System.Data.DataTable
 
         Dim field_list As String
         Dim order_by_clause As String

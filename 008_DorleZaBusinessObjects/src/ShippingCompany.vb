@@ -481,7 +481,7 @@ Public Class ShippingCompany
         ' CInt(Nothing) is also 0, so a missing value gets this warning as well; a non-numeric
         ' string throws InvalidCastException.
         If CInt(value) = 0 Then
-            Return New MethodResult(MethodResult.MethodResultStatus.Warning, "Unable to open record where Id has not been specified.")
+            Return New MethodResult(IMethodResult.MethodResultStatus.Warning, "Unable to open record where Id has not been specified.")
         End If
         Dim filterArgs As New ShippingCompany.FilterArguments
 
@@ -586,10 +586,10 @@ Public Class ShippingCompany
                     If broadCastEvents Then
                         Me.Broadcast(CType(mSoftAction, IObjectEvents.zalbeRexAction), Me.ID)
                     End If
-                    mr.Result = MethodResult.MethodResultStatus.Success
+                    mr.Result = IMethodResult.MethodResultStatus.Success
 
                 Else
-                    mr.Result = MethodResult.MethodResultStatus.ErrorsReturned
+                    mr.Result = IMethodResult.MethodResultStatus.ErrorsReturned
                 End If
 
                 Return mr
@@ -612,7 +612,7 @@ Public Class ShippingCompany
                     Return New MethodResult(errors)
 
                 ElseIf Not Me.HasChanges Then
-                    Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                    Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Else
                     '####################################################################
@@ -628,7 +628,7 @@ Public Class ShippingCompany
                         ' itself fails.
                         If iRowsAffected = 0 Then
                             Me.ReOpenRequired = True
-                            Return New MethodResult(MethodResult.MethodResultStatus.RecordChangedByAnotherUser)
+                            Return New MethodResult(IMethodResult.MethodResultStatus.RecordChangedByAnotherUser)
                         End If
 
                         '############################################################################################
@@ -666,7 +666,7 @@ Public Class ShippingCompany
                         Me.OldId = Me.ID
                         mbIsNew = False
 
-                        myMethodResult.Result = MethodResult.MethodResultStatus.Success
+                        myMethodResult.Result = IMethodResult.MethodResultStatus.Success
 
                     Catch ex As Exception
                         myMethodResult = New MethodResult("Error Saving Shipping Company", ex)
@@ -690,9 +690,9 @@ Public Class ShippingCompany
                 Dim iRowsAffected = Me.mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, mr.ErrorMessage)
 
                 If iRowsAffected Then
-                    mr.Result = MethodResult.MethodResultStatus.Success
+                    mr.Result = IMethodResult.MethodResultStatus.Success
                 Else
-                    mr.Result = MethodResult.MethodResultStatus.ErrorsReturned
+                    mr.Result = IMethodResult.MethodResultStatus.ErrorsReturned
                 End If
 
                 Return mr
@@ -717,7 +717,7 @@ Public Class ShippingCompany
                             Me.AddNew()
 
                             Dim mResult = Me.SaveRecord(False)
-                            If mResult.Result <> MethodResult.MethodResultStatus.Success Then
+                            If mResult.Result <> IMethodResult.MethodResultStatus.Success Then
                                 Return mResult
                             End If
                         End If
@@ -732,13 +732,13 @@ Public Class ShippingCompany
                             '// Record Exists so lets delete it.
                             Me.EnforceDelete = True
                             Dim mResult As IMethodResult = Me.DeleteRecordsByFilterArguments(myFilter, False, True)
-                            If mResult.Result <> MethodResult.MethodResultStatus.Success Then
+                            If mResult.Result <> IMethodResult.MethodResultStatus.Success Then
                                 Return mResult
                             End If
                         End If
                     Next
 
-                    Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                    Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 End With
         End Select
     End Function
@@ -955,7 +955,7 @@ Public Class ShippingCompany
         ' match and goes on to the open. A value of Nothing throws NullReferenceException
         ' here.
         If value.Equals(0) Then
-            Return New MethodResult(MethodResult.MethodResultStatus.Warning, "Unable to delete " + Me.ClassNameAsWords + " & record where " + FieldNames.ShippingCompanyId + " has not been specified.")
+            Return New MethodResult(IMethodResult.MethodResultStatus.Warning, "Unable to delete " + Me.ClassNameAsWords + " & record where " + FieldNames.ShippingCompanyId + " has not been specified.")
         End If
 
         Select Case mSysArgs.ClientType
@@ -969,10 +969,10 @@ Public Class ShippingCompany
                     If broadCastEvents Then
                         Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
                     End If
-                    mr.Result = MethodResult.MethodResultStatus.Success
+                    mr.Result = IMethodResult.MethodResultStatus.Success
 
                 Else
-                    mr.Result = MethodResult.MethodResultStatus.ErrorsReturned
+                    mr.Result = IMethodResult.MethodResultStatus.ErrorsReturned
                 End If
                 myMethodResult = mr
 
@@ -986,10 +986,10 @@ Public Class ShippingCompany
                     '//  I'm enforcing the delete as the record has already been deleted.
                     If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                         '//  No harm in silently processing again (deleting an already deleted record) when delete is not enforced.
-                        Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                        Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 
-                    If Not (myMethodResult.Result = MethodResult.MethodResultStatus.Success) Then
+                    If Not (myMethodResult.Result = IMethodResult.MethodResultStatus.Success) Then
                         Return myMethodResult
                     End If
 
@@ -997,12 +997,12 @@ Public Class ShippingCompany
                     ' warnings do not stop the delete; the caller's ignoreWarnings is only
                     ' passed on to DeleteChildren.
                     myMethodResult = Me.DeleteRecordOK(value, True)
-                    If Not (myMethodResult.Result = MethodResult.MethodResultStatus.Success) Then
+                    If Not (myMethodResult.Result = IMethodResult.MethodResultStatus.Success) Then
                         Return myMethodResult
                     End If
 
                     myMethodResult = Me.DeleteChildren(CInt(value), broadCastEvents, ignoreWarnings)
-                    If Not (myMethodResult.Result = MethodResult.MethodResultStatus.Success) Then
+                    If Not (myMethodResult.Result = IMethodResult.MethodResultStatus.Success) Then
                         Return myMethodResult
                     End If
 
@@ -1031,7 +1031,7 @@ Public Class ShippingCompany
                         Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
 
-                    myMethodResult = New MethodResult(MethodResult.MethodResultStatus.Success)
+                    myMethodResult = New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
                     ' Only a SqlException whose ErrorCode equals this constant is reported
@@ -1065,16 +1065,16 @@ Public Class ShippingCompany
         '##############################################################
         '// Do you need to check any criteria prior to record delete.
 
-        Dim myMethodResult As New MethodResult(MethodResult.MethodResultStatus.Warning)
+        Dim myMethodResult As New MethodResult(IMethodResult.MethodResultStatus.Warning)
 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WinClient,
                 ISystemArguments.ClientTypeIndex.WebClient
 
                 If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, myMethodResult.ErrorMessage, myMethodResult.WarningMessage, ignoreWarnings) Then
-                    myMethodResult.Result = MethodResult.MethodResultStatus.Success
+                    myMethodResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
-                    myMethodResult.Result = MethodResult.MethodResultStatus.Warning
+                    myMethodResult.Result = IMethodResult.MethodResultStatus.Warning
                 End If
 
                 Return myMethodResult
@@ -1086,14 +1086,14 @@ Public Class ShippingCompany
                     Return myMethodResult
 
                 ElseIf ignoreWarnings Then
-                    Return New MethodResult(MethodResult.MethodResultStatus.Success)
+                    Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 ElseIf Len(myMethodResult.WarningMessage) > 0 Then
                     Return myMethodResult
 
                 End If
 
-                myMethodResult.Result = MethodResult.MethodResultStatus.Success
+                myMethodResult.Result = IMethodResult.MethodResultStatus.Success
 
                 Return myMethodResult
         End Select
@@ -1136,7 +1136,7 @@ Public Class ShippingCompany
         ' its checks and the delete, and stops on any non-Success result.
         Try
 
-            Return New MethodResult(MethodResult.MethodResultStatus.Success)
+            Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
             Return New MethodResult("Error deleting child records for Shipping Company", ex)
@@ -1179,7 +1179,7 @@ Public Class ShippingCompany
         Dim oldDeletedDate As Date
 
         mResult = myShippingCompany.OpenRecord(value)
-        If Not mResult.Result = MethodResult.MethodResultStatus.Success Then
+        If Not mResult.Result = IMethodResult.MethodResultStatus.Success Then
             Throw New ApplicationException(mResult.ErrorMessage)
         End If
 
@@ -1192,7 +1192,7 @@ Public Class ShippingCompany
         myShippingCompany.DeletedDate = Constants.EmptyDateValue
         mResult = myShippingCompany.SaveRecord()
 
-        If Not mResult.Result = MethodResult.MethodResultStatus.Success Then
+        If Not mResult.Result = IMethodResult.MethodResultStatus.Success Then
             Throw New ApplicationException(mResult.ErrorMessage)
         End If
 

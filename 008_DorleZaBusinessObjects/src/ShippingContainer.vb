@@ -13,7 +13,7 @@ Imports Torvovia.Interfaces
 
 ''' <summary>
 ''' Business object for one ShippingContainer row. Field values live in mDataRow. Saves and
-''' deletes go either through mSysArgs.DalvaVanProvider (UltraThin and Windows clients) or
+''' deletes go either through mSysArgs.DalvaVanProvider (UltraThin and WCF clients) or
 ''' straight to SQL Server through mDb. Every query here uses the columns listed in FieldNames,
 ''' mDataTableInit and GetOpenRecordSelect, so a new column has to be added in all of those
 ''' places.
@@ -507,7 +507,7 @@ Public Class ShippingContainer
             ' Remote clients hand the whole save to the data provider. No local validation or
             ' SQL runs on this path, and events are broadcast only if the provider reports
             ' success.
-            Case ISystemArguments.ClientTypeIndex.UltraThin, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.UltraThin, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Dim providerResult As New MethodResult()
                 If mSysArgs.DalvaVanProvider.SaveRecordData(
                     CType(Me, IDataObject), providerResult.ErrorMessage) Then
@@ -593,7 +593,7 @@ Public Class ShippingContainer
         As IMethodResult
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.UltraThin, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.UltraThin, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Dim providerResult As New MethodResult()
                 If mSysArgs.DalvaVanProvider.SaveCheckedListData(
                     CType(Me, IDataObject), parentObjectTypeName, parentId, checkedValues, unCheckedValues,
@@ -855,7 +855,7 @@ Public Class ShippingContainer
         End If
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.UltraThin, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.UltraThin, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Dim providerResult As IMethodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(
                     CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) _
@@ -921,7 +921,7 @@ Public Class ShippingContainer
         Dim result As MethodResult = New MethodResult(IMethodResult.MethodResultStatus.Failure)
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.UltraThin, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.UltraThin, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 If mSysArgs.DalvaVanProvider.DeleteRecordOK(
                     CType(Me, IDataObject), value, result.ErrorMessage, result.WarningMessage, ignoreWarnings) _
                     Then
@@ -1136,7 +1136,7 @@ Public Class ShippingContainer
         Dim listSqlGroupBy As String
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.UltraThin, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.UltraThin, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
             Case Else
                 ' In Visual Basic a Nothing string compares equal to "", so a Nothing
@@ -1272,7 +1272,7 @@ Public Class ShippingContainer
                                                     ByVal filterArgs As IFilterArguments) As DataSet
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.UltraThin, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.UltraThin, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
             Case Else
                 ' No fetch names are defined locally. On the direct database path every call
@@ -1295,7 +1295,7 @@ Public Class ShippingContainer
                                                  ByRef errmsg As String) As Boolean
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.UltraThin, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.UltraThin, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
             Case Else
                 ' No method names are defined locally. On the direct path this always returns
@@ -1317,7 +1317,7 @@ Public Class ShippingContainer
                                                  ByRef errMsg As String) As Boolean
 
         Select Case mSysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.UltraThin, ISystemArguments.ClientTypeIndex.Windows
+            Case ISystemArguments.ClientTypeIndex.UltraThin, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
             Case Else
 

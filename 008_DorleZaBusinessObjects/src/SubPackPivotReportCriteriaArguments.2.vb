@@ -634,13 +634,17 @@ Partial Public Class ReportDataFactory
       SetFilter(ViewTableName, "PlantsWasted", DbType.Int32, value, arithOperator, "Plants Wasted" & arithOperator & " " & description, "PlantsWasted")
     End Sub
     ''' <summary>
-    ''' Read-only. The filter is set only through SetPlantsWasted, and the operator argument is not
-    ''' used by the getter.
+    ''' SetPlantsWasted also sets the filter. The operator argument is not used by the getter.
     ''' </summary>
-    Public ReadOnly Property PlantsWasted(Optional ByVal arithOperator As String = "=") As Int32
+    Public Property PlantsWasted(Optional ByVal arithOperator As String = "=") As Int32
       Get
         Return GetFilterValue(Of Int32)(ViewTableName, "PlantsWasted", Int32.MinValue)
       End Get
+      Set(ByVal value As Integer)
+          ' The description uses the raw number, e.g. value 10 with ">"
+          ' gives "Plants Wasted > 10".
+          Me.SetFilter(ViewTableName, "PlantsWasted", DbType.Int32, value, arithOperator, "Plants Wasted " & arithOperator & " " & Convert.ToString(value), "PlantsWasted")
+      End Set
     End Property
 #End Region
 

@@ -1561,7 +1561,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of List(Of Integer))(TABLE_NAME, "SubsidyId", New List(Of Integer))
             End Get
             Set(ByVal Value As List(Of Integer))
-                SetFilter(TABLE_NAME, "SubsidyId", Data.DbType.Int32, Value, arithOperator)
+                SetFilter(TABLE_NAME, "SubsidyId", Global.System.Data.DbType.Int32, Value, arithOperator)
             End Set
         End Property
 
@@ -1570,7 +1570,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "SubsidyId", 0)
             End Get
             Set(ByVal Value As Integer)
-                SetFilter(TABLE_NAME, "SubsidyId", Data.DbType.Int32, Value, arithOperator)
+                SetFilter(TABLE_NAME, "SubsidyId", Global.System.Data.DbType.Int32, Value, arithOperator)
             End Set
         End Property
 
@@ -1581,7 +1581,7 @@ Imports System.Reflection
             Set(ByVal Value As String)
                 ' Codes are sent as AnsiString in filters, while SaveRecord sends them as
                 ' DbType.String.
-                SetFilter(TABLE_NAME, "SubsidyCode", Data.DbType.AnsiString, Value, arithOperator)
+                SetFilter(TABLE_NAME, "SubsidyCode", Global.System.Data.DbType.AnsiString, Value, arithOperator)
             End Set
         End Property
 
@@ -1590,7 +1590,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of String)(TABLE_NAME, DISPLAY_FIELDNAME, "")
             End Get
             Set(ByVal Value As String)
-                SetFilter(TABLE_NAME, DISPLAY_FIELDNAME, Data.DbType.AnsiString, Value, arithOperator)
+                SetFilter(TABLE_NAME, DISPLAY_FIELDNAME, Global.System.Data.DbType.AnsiString, Value, arithOperator)
             End Set
         End Property
 
@@ -1608,7 +1608,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of Date)(TABLE_NAME, "DeletedDate", Date.MinValue)
             End Get
             Set(ByVal Value As Date)
-                SetFilter(TABLE_NAME, "DeletedDate", Data.DbType.DateTime, Value, arithOperator)
+                SetFilter(TABLE_NAME, "DeletedDate", Global.System.Data.DbType.DateTime, Value, arithOperator)
             End Set
         End Property
 
@@ -1629,7 +1629,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of Date)(TABLE_NAME, "CreatedDateTime", Date.MinValue)
             End Get
             Set(ByVal Value As Date)
-                SetFilter(TABLE_NAME, "CreatedDateTime", Data.DbType.DateTime, Value, arithOperator)
+                SetFilter(TABLE_NAME, "CreatedDateTime", Global.System.Data.DbType.DateTime, Value, arithOperator)
             End Set
         End Property
 
@@ -1642,7 +1642,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of Byte())(TABLE_NAME, "ConcurTimeStamp", Nothing)
             End Get
             Set(ByVal Value As Byte())
-                SetFilter(TABLE_NAME, "ConcurTimeStamp", Data.DbType.Binary, Value, arithOperator)
+                SetFilter(TABLE_NAME, "ConcurTimeStamp", Global.System.Data.DbType.Binary, Value, arithOperator)
             End Set
         End Property
 
@@ -1651,7 +1651,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "SubsidyTypeId", 0)
             End Get
             Set(ByVal Value As Integer)
-                SetFilter(TABLE_NAME, "SubsidyTypeId", Data.DbType.Int32, Value, arithOperator)
+                SetFilter(TABLE_NAME, "SubsidyTypeId", Global.System.Data.DbType.Int32, Value, arithOperator)
             End Set
         End Property
 

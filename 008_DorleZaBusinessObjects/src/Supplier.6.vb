@@ -7,12 +7,6 @@ Partial Public Class Supplier
 	Inherits BaseBusinessClass
 	Implements ICharacteristicType
 
-       ''' <summary>
-       ''' This is built from DISPLAY_FIELDNAME, so renaming that field also changes the mobile
-       ''' list's sort column.
-       ''' </summary>
-       Private Const LIST_SQL_ORDER_BY As String = " ORDER BY " + DISPLAY_FIELDNAME
-
 #Region " FRAMEWORK CODE - USE ""CodeSmith\PropertiesDatabaseTable.cst"" TO REGENERATE !!! "
 
 #Region " Base Class Properties and Methods overrides "
@@ -309,7 +303,7 @@ Partial Public Class Supplier
 		FetchListForComboControlByDeletedDate = FetchListForComboControl(CType(sqlParams, Torvovia.Interfaces.IFilterArguments), excludeSystemDefault)
 	End Function
 
-	Public Function FetchListForComboControl(filterArgs As Torvovia.Interfaces.IFilterArguments, excludeSystemDefault As Boolean) As DataTable
+	Public Overloads Function FetchListForComboControl(filterArgs As Torvovia.Interfaces.IFilterArguments, excludeSystemDefault As Boolean) As DataTable
 		Dim szSelectFields, szSelectOptions, szOrderByFields, szWhere As String
 		' filterArgs must not be Nothing. Its OptionalStringArgument is read here, before the
 		' check further down. Only an empty argument is supported; any other value throws.

@@ -534,14 +534,5 @@ SupplierModule ON Supplier.SupplierId = SupplierModule.SupplierId"
             End Set
         End Property
 
-        ''' <summary>
-        ''' This property has no setter, so this class cannot set a filter on AccountingBranchId.
-        ''' Reads return 0 unless the filter was set elsewhere.
-        ''' </summary>
-        ReadOnly Property AccountingBranchId(Optional ByVal arithOperator As String = "=") As Integer
-            Get
-                Return Me.GetFilterValue(Of Integer)(Supplier.TABLE_NAME, "AccountingBranchId", 0)
-            End Get
-        End Property
     End Class
 End Class

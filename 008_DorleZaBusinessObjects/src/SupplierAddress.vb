@@ -2,6 +2,4 @@ Imports DorleZa.Interfaces.Logistics
 Imports DorleZa.Models.Logistics
 
 Partial Public Class SupplierAddress
-    Inherits SupplierAddressBase
-
 End Class

@@ -9,7 +9,7 @@ Imports Torvovia.Core
 Imports Torvovia.Core.Data
 Imports Torvovia.Interfaces
 Imports Torvovia.Interfaces.Constants
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 
 <DataContract()>
 Public Class SupplierModulePickerGroup

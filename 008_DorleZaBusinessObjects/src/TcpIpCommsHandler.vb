@@ -1,4 +1,4 @@
-Imports DorleZa.Interfaces.IHardwarePeripheralCommsHandler
+Imports DataReceivedEventArgs = DorleZa.Interfaces.IHardwarePeripheralCommsHandler.DataReceivedEventArgs
 Imports System.Net.Sockets
 Imports System.Text
 ''' <summary>
@@ -126,7 +126,7 @@ Public Class TcpIpCommsHandler
   End Sub
 
   Public Property Config As Interfaces.IHardwarePeripheralCommsHandler.ConnectionSettings _
-    Implements Interfaces.IHardwarePeripheralCommsHandler.ConnectionSettings
+    Implements Interfaces.IHardwarePeripheralCommsHandler.Config
 
 #End Region
 

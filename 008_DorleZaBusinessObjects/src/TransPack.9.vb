@@ -581,20 +581,6 @@ Partial Public Class TransPack
             End Set
         End Property
     
-        ''' <summary>
-        ''' Because this is Decimal rather than Integer, fractional values can be filtered.
-        ''' Example: filter.PalletSpaces("&lt;") = 1D selects rows using less than one full
-        ''' space, such as 0.5.
-        ''' </summary>
-        Public Property PalletSpaces(Optional arithOperator As String = "=") As Decimal
-            Get
-                Return GetFilterValue(Of Decimal)(TransPack.TABLE_NAME, "PalletSpaces", 0)
-            End Get
-            Set(value As Decimal)
-                SetFilter(TransPack.TABLE_NAME, "PalletSpaces", DbType.Decimal, value, arithOperator)
-            End Set
-        End Property
-    
     End Class
 
 End Class

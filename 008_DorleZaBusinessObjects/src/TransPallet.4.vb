@@ -1,10 +1,10 @@
 Imports Torvovia.Interfaces.Constants
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
 Imports System.Data.Common
 Imports System.Data.SqlClient
-Imports Torvovia.Interfaces.ISystemArguments
+Imports ClientTypeIndex = Torvovia.Interfaces.ISystemArguments.ClientTypeIndex
 Imports DorleZa.Interfaces
 Imports Microsoft.Practices.EnterpriseLibrary.Data
 

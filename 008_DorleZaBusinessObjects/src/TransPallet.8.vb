@@ -8,20 +8,6 @@ Partial Public Class TransPallet
         Inherits BaseFilterArguments
 
         ''' <summary>
-        ''' Weight is write-only, so unlike the other filters here the value already set cannot be
-        ''' read back through this property. The operator argument goes straight to SetFilter, so
-        ''' passing any operator other than the default IS_EQUAL_TO_OPERATOR replaces the equality
-        ''' test for this weight condition.
-        ''' </summary>
-        Public WriteOnly Property Weight(Optional arithOperator As String = BaseFilterArguments.IS_EQUAL_TO_OPERATOR) As Decimal
-            Set(value As Decimal)
-                ' DbType.Decimal keeps fractional weights, which an integer parameter type would
-                ' lose.
-                MyBase.SetFilter(TransPallet.TABLE_NAME, TransPallet.FieldNames.Weight, DbType.Decimal, value, arithOperator)
-            End Set
-        End Property
-
-        ''' <summary>
         ''' The getter ignores arithOperator and looks the filter up by table and column only, so
         ''' TemperatureTypeId with any operator reads back the same value. 0 is the fallback handed
         ''' to GetFilterValue, and every integer filter below uses the same 0 fallback.

@@ -19,6 +19,38 @@ Partial Public Class TransactionManager
     Private mDbTransaction As System.Data.Common.DbTransaction
 
     ''' <summary>
+    ''' The handlers that have a bulk path (BulkTransactionManager) take it when this is set.
+    ''' </summary>
+    Public Property UseBulkMethods As Boolean
+    ''' <summary>
+    ''' A created pallet takes the location room its TransPallet names when this is set.
+    ''' </summary>
+    Public Property SetDefaultLocation As Boolean
+    ''' <summary>
+    ''' Process stops the pallet pack cache first unless this is set.
+    ''' </summary>
+    Public Property UsePackCache As Boolean
+
+    Public Sub New(ByVal sysArgs As ISystemArguments, ByVal transaction As System.Data.Common.DbTransaction)
+        mSysArgs = sysArgs
+        mDbTransaction = transaction
+    End Sub
+
+    ''' <summary>
+    ''' A new, unsaved header of the given type for the current user, dated now. computerName is the
+    ''' device the transaction comes from. Process saves the header with its lines.
+    ''' </summary>
+    Public Function CreateTransHeader(ByVal transType As TransTypeIndex, Optional ByVal computerName As String = "") As TransHeader
+        Dim header As New TransHeader(mSysArgs, mDbTransaction)
+        header.AddNew()
+        header.TransTypeId = transType
+        header.AppUserId = CInt(mSysArgs.AppUserId)
+        header.ComputerName = computerName
+        header.TransactionDate = Now
+        Return header
+    End Function
+
+    ''' <summary>
     ''' Entry point for one transaction. The header is validated, then dispatched on TransTypeId
     ''' to a single handler. Any validation or handler failure is raised as an exception instead
     ''' of being returned.

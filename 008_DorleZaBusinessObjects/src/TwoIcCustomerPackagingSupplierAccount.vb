@@ -247,7 +247,7 @@ Public Class TwoIcCustomerPackagingSupplierAccount
     ''' Gets the Customer ID of this Two Ic Customer Packaging Supplier Account.
     ''' </summary>
     <DisplayName("Customer"), _
-    RadPropertyKeyAttribute(TABLE_NAME, FieldNames.CustomerId), _
+    RadPropertyKey(TABLE_NAME, FieldNames.CustomerId), _
     ComponentModel.DataAnnotations.Required(ErrorMessage:="Customer is required"), _
     ComponentModel.DataAnnotations.UIHint("DDLCustomers"), _
     RadListFilter(True, 0)> _
@@ -302,7 +302,7 @@ Public Class TwoIcCustomerPackagingSupplierAccount
     ''' Gets the Packaging Material Supplier ID of this Two Ic Customer Packaging Supplier Account.
     ''' </summary>
     <DisplayName("Packaging Material Supplier"), _
-    RadPropertyKeyAttribute(TABLE_NAME, FieldNames.PackagingMaterialSupplierId), _
+    RadPropertyKey(TABLE_NAME, FieldNames.PackagingMaterialSupplierId), _
     ComponentModel.DataAnnotations.Required(ErrorMessage:="Packaging Material Supplier is required"), _
     ComponentModel.DataAnnotations.UIHint("DDLPackagingMaterialSuppliers"), _
     RadListFilter(True, 0)> _
@@ -354,7 +354,7 @@ Public Class TwoIcCustomerPackagingSupplierAccount
     ''' Gets the Account Number of this Two Ic Customer Packaging Supplier Account.
     ''' </summary>
     <DisplayName("Account Number"), _
-    RadPropertyKeyAttribute(TABLE_NAME, DISPLAY_FIELDNAME), _
+    RadPropertyKey(TABLE_NAME, DISPLAY_FIELDNAME), _
     ComponentModel.DataAnnotations.StringLengthAttribute(100), _
     ComponentModel.DataAnnotations.Required(ErrorMessage:="Account Number is required")> _
     Public Property AccountNumber() As String
@@ -372,7 +372,7 @@ Public Class TwoIcCustomerPackagingSupplierAccount
     ''' Gets the Deleted Date of this Two Ic Customer Packaging Supplier Account.
     ''' </summary>
     <DisplayName("Deleted Date"), _
-    RadPropertyKeyAttribute(TABLE_NAME, FieldNames.DeletedDate), _
+    RadPropertyKey(TABLE_NAME, FieldNames.DeletedDate), _
     ComponentModel.DataAnnotations.DisplayFormatAttribute(DataFormatString:="{0:dd/MM/yy}")> _
     Public Property DeletedDate() As Date
         Get
@@ -391,7 +391,7 @@ Public Class TwoIcCustomerPackagingSupplierAccount
     ''' Gets the Created Date Time of this Two Ic Customer Packaging Supplier Account.
     ''' </summary>
     <DisplayName("Created Date Time"), _
-    RadPropertyKeyAttribute(TABLE_NAME, FieldNames.CreatedDateTime), _
+    RadPropertyKey(TABLE_NAME, FieldNames.CreatedDateTime), _
     ComponentModel.DataAnnotations.DisplayFormatAttribute(DataFormatString:="{0:dd/MM/yy}")> _
     Public ReadOnly Property CreatedDateTime() As Date
         Get
@@ -410,7 +410,7 @@ Public Class TwoIcCustomerPackagingSupplierAccount
     ''' Get/Sets the Concur Time Stamp of this Two Ic Customer Packaging Supplier Account.
     ''' </summary>
     <DisplayName("Concur Time Stamp"), _
-    RadPropertyKeyAttribute(TABLE_NAME, FieldNames.ConcurTimeStamp), _
+    RadPropertyKey(TABLE_NAME, FieldNames.ConcurTimeStamp), _
     ComponentModel.DataAnnotations.UIHint("HiddenInput")> _
     Public Overrides Property ConcurTimeStamp() As Byte()
         Get

@@ -216,7 +216,7 @@ Public Class Util
         End If
     End Function
 
-    Public Shared Function GetCurrentActivePackrunForGrader(graderId As Integer, sysargs As Interfaces.ISystemArguments) As Integer
+    Public Shared Function GetCurrentActivePackrunForGrader(graderId As Integer, sysargs As Torvovia.Interfaces.ISystemArguments) As Integer
         Try
             Dim packrun As New Packrun(sysargs)
             Dim packrunArgs As New Packrun.FilterArguments
@@ -234,7 +234,7 @@ Public Class Util
         End Try
     End Function
 
-    Public Shared Function GetCurrentActivePackruns(sysargs As Interfaces.ISystemArguments, trans As DbTransaction) As IEnumerable(Of Packrun)
+    Public Shared Function GetCurrentActivePackruns(sysargs As Torvovia.Interfaces.ISystemArguments, trans As DbTransaction) As IEnumerable(Of Packrun)
         Dim packrun As New Packrun(sysargs, trans)
         Dim fargs As New Packrun.FilterArguments
         fargs.Active = True
@@ -389,7 +389,7 @@ Public Class Util
         End If
     End Function
 
-    Public Shared Function ValidateAustralianBankAccount(accountNumber As String) As Interfaces.IMethodResult
+    Public Shared Function ValidateAustralianBankAccount(accountNumber As String) As Torvovia.Interfaces.IMethodResult
         Try
             Dim bits = accountNumber.Split("-")
             If bits.Count <> 2 Then
@@ -402,10 +402,10 @@ Public Class Util
 
             If Not String.IsNullOrEmpty(ex) Then Throw New Exception(ex)
 
-            Return New Core.MethodResult(Interfaces.IMethodResult.MethodResultStatus.Success)
+            Return New Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
-            Return New Core.MethodResult(Interfaces.IMethodResult.MethodResultStatus.Fail, $"Invalid account number:{vbCrLf}{ex.Message}")
+            Return New Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Fail, $"Invalid account number:{vbCrLf}{ex.Message}")
         End Try
     End Function
 
@@ -413,7 +413,7 @@ Public Class Util
     'Convert datatype from db datetime to VB datetime
     Public Shared Function GetSanitisedDate(dateString As String) As Date
         If String.IsNullOrEmpty(dateString) Then
-            Return Interfaces.Constants.EmptyDateValue
+            Return Torvovia.Interfaces.Constants.EmptyDateValue
         Else
             dateString = dateString.Replace("p.m.", "PM")
             dateString = dateString.Replace("a.m.", "AM")
@@ -559,7 +559,7 @@ Public Class Util
             End With
             Return result
         Catch ex As Exception
-            Throw New Core.MethodResultException(New Core.MethodResult(Interfaces.IMethodResult.MethodResultStatus.MissingInvalidData, "The provided FTP URI is invalid."))
+            Throw New Core.MethodResultException(New Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.MissingInvalidData, "The provided FTP URI is invalid."))
         End Try
     End Function
 
@@ -611,12 +611,12 @@ Public Class Util
     ''' <param name="isRequired">If True, an error will be thrown if no value is supplied. If False, -1 will be returned when no value is supplied and a record with id -1 exists</param>
     Public Shared Function GetBusinessObjectId(Of T As Core.BaseBusinessClass)(fieldName As String, fieldValue As Object, Optional isRequired As Boolean = False) As Integer
         Dim obj As T = Activator.CreateInstance(GetType(T))
-        Dim argsObj As Interfaces.IFilterArguments = obj.CreateInstanceOfFilterArguments()
+        Dim argsObj As Torvovia.Interfaces.IFilterArguments = obj.CreateInstanceOfFilterArguments()
 
         If String.IsNullOrEmpty(fieldValue) Then
             argsObj.SetProperty(obj.PrimaryKeyFieldName, -1, -1)
             If isRequired OrElse Not obj.RecordExists(argsObj) Then
-                Throw New Core.MethodResultException(New Core.MethodResult(Interfaces.IMethodResult.MethodResultStatus.MissingInvalidData, $"Unable to find a record for {Core.Util.ConvertPascalCase(obj.ClassNameAsWords)}: {fieldName} is required."))
+                Throw New Core.MethodResultException(New Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.MissingInvalidData, $"Unable to find a record for {Core.Util.ConvertPascalCase(obj.ClassNameAsWords)}: {fieldName} is required."))
             Else
                 Return -1
             End If
@@ -626,7 +626,7 @@ Public Class Util
             If dt.Rows.Count = 1 Then
                 Return dt.AsEnumerable.First.NzInt(obj.PrimaryKeyFieldName)
             Else
-                Throw New Core.MethodResultException(New Core.MethodResult(Interfaces.IMethodResult.MethodResultStatus.MissingInvalidData, $"Unable to find a {Core.Util.ConvertPascalCase(obj.ClassNameAsWords)} record for {fieldValue}."))
+                Throw New Core.MethodResultException(New Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.MissingInvalidData, $"Unable to find a {Core.Util.ConvertPascalCase(obj.ClassNameAsWords)} record for {fieldValue}."))
             End If
         End If
     End Function
@@ -657,7 +657,7 @@ Public Class Util
     ''' <summary>
     ''' Delegate to lookup scalar values from relations - only implemented on the client layer
     ''' </summary>
-    Public Delegate Function RelationValuesLookup(args As Interfaces.IFilterArguments) As DataTable
+    Public Delegate Function RelationValuesLookup(args As Torvovia.Interfaces.IFilterArguments) As DataTable
 
     ''' <summary>
     ''' Function to load datatable from CSV file.
@@ -690,7 +690,7 @@ Public Class Util
 
     End Function
 
-    Public Shared Function GetPalletNumber(sysArgs As Interfaces.ISystemArguments, palletNumber As String, Optional ByRef multipleNumbersFound As Boolean = False) As String
+    Public Shared Function GetPalletNumber(sysArgs As Torvovia.Interfaces.ISystemArguments, palletNumber As String, Optional ByRef multipleNumbersFound As Boolean = False) As String
         Dim reg As AppRegistryWraper = Registry.AppReg(sysArgs)
 
         If reg.ScanAlternatePalletNumber Then
@@ -744,16 +744,16 @@ Public Class Util
         Return palletNumber
     End Function
 
-    Public Shared Async Function WrapActionInTransactionAsync(sysArgs As Interfaces.ISystemArguments, action As Func(Of DbTransaction, Task(Of Interfaces.IMethodResult)), Optional cacheObjectEvents As Boolean = False) As Task(Of Interfaces.IMethodResult)
+    Public Shared Async Function WrapActionInTransactionAsync(sysArgs As Torvovia.Interfaces.ISystemArguments, action As Func(Of DbTransaction, Task(Of Torvovia.Interfaces.IMethodResult)), Optional cacheObjectEvents As Boolean = False) As Task(Of Torvovia.Interfaces.IMethodResult)
         If cacheObjectEvents Then sysArgs.ObjectEvents.CacheStart()
 
-        Dim result As Interfaces.IMethodResult
+        Dim result As Torvovia.Interfaces.IMethodResult
         Try
             Using conn As DbConnection = sysArgs.Db.CreateConnection()
                 conn.Open()
                 Using trans As DbTransaction = conn.BeginTransaction()
                     result = Await action.Invoke(trans)
-                    If result.Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then
+                    If result.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
                         trans.Rollback()
                         If cacheObjectEvents Then sysArgs.ObjectEvents.CacheDrop()
                         Return result
@@ -767,7 +767,7 @@ Public Class Util
         End Try
 
         If cacheObjectEvents Then
-            If result Is Nothing OrElse result.Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then
+            If result Is Nothing OrElse result.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
                 sysArgs.ObjectEvents.CacheDrop()
             Else
                 Try

@@ -89,7 +89,7 @@ Public Class Variety
         Return sReturn
     End Function
 
-    Public Overrides ReadOnly Property DisplayClassName As String
+    Public ReadOnly Property DisplayClassName As String
         Get
             Return ClassNameToText
         End Get
@@ -278,7 +278,7 @@ Public Class Variety
     <DisplayName("Deleted Date")> _
     <RadPropertyKey(TABLE_NAME, Variety.FieldNames.DeletedDate)> _
     <DisplayFormat(DataFormatString:="{0:dd/MM/yy}")> _
-    Public Overrides Property DeletedDate() As Date
+    Public Property DeletedDate() As Date
         Get
             Return mDataRow(FieldNames.DeletedDate)
         End Get

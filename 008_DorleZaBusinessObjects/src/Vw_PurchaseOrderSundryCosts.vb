@@ -110,7 +110,7 @@ Public Class vw_PurchaseOrderSundryCosts
 
         <RadPropertyKey(vw_PurchaseOrderSundryCosts.TABLE_NAME, "PurchaseOrderId")>
         <System.ComponentModel.DisplayName("False")>
-        Default Public Property PurchaseOrderId(Optional arithOperator As String = "=") As Integer
+        Public Property PurchaseOrderId(Optional arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(vw_PurchaseOrderSundryCosts.TABLE_NAME, "PurchaseOrderId", 0)
             End Get

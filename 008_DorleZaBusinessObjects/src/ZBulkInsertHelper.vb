@@ -117,7 +117,7 @@ Public Class ZBulkInsertHelper
 
   End Function
 
-  Private Function AddChildRow(bo As BaseBusinessClass, row As Data.DataRow) As IMethodResult
+  Private Function AddChildRow(bo As BaseBusinessClass, row As Global.System.Data.DataRow) As IMethodResult
     Return Me._childrenInsertHelper.AddRow(bo, row, False)
   End Function
 

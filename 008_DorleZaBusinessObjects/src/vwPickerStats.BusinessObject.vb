@@ -101,7 +101,7 @@ Partial Public Class vw_PickerStats
     ''' </summary>
     <System.ComponentModel.DisplayName("False")> _
     <Torvovia.Interfaces.RadPropertyKey("vw_PickerStats", "ReceiptedDate")> _
-    Public Default Property ReceiptedDate(Optional ByVal arithOperator As String = "=") As DateTime
+    Public Property ReceiptedDate(Optional ByVal arithOperator As String = "=") As DateTime
       Get
         ' DateTime.MinValue is passed as the fallback value.
         Return GetFilterValue(Of DateTime)(TABLE_NAME, FieldNames.ReceiptedDate, DateTime.MinValue)

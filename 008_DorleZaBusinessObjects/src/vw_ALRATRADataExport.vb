@@ -139,8 +139,8 @@ Public Class vw_ALRATRADataExport
         ''' Default is allowed here only because the property takes a parameter. Through the default
         ''' form, the argument is the comparison operator, which is "=" when left out.
         ''' </summary>
-        <DisplayName("False"), RadPropertyKeyAttribute("vw_ALRATRADataExport", "SupplierCode")> _
-        Default Public Property SupplierCode(Optional ByVal arithOperator As String = "=") As String
+        <DisplayName("False"), RadPropertyKey("vw_ALRATRADataExport", "SupplierCode")> _
+        Public Property SupplierCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.SupplierCode, "")
             End Get

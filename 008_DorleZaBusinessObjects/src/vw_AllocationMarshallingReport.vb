@@ -26,7 +26,7 @@ Public Class vw_AllocationMarshallingReport
         ''' This list form and the single-value DespatchId property both filter on the same
         ''' DespatchID column.
         ''' </summary>
-        <RadPropertyKeyAttribute(TABLE_NAME, "DespatchID")>
+        <RadPropertyKey(TABLE_NAME, "DespatchID")>
         Public WriteOnly Property DespatchIds(Optional ByVal arithOperator As String = OpEquals) As List(Of Integer)
             Set(ByVal value As List(Of Integer))
                 SetFilter(TABLE_NAME, "DespatchID", DbType.Int32, value, arithOperator, "DespatchIds", "DespatchIds")
@@ -34,7 +34,7 @@ Public Class vw_AllocationMarshallingReport
         End Property
 
         <System.ComponentModel.DisplayName("False")>
-        <RadPropertyKeyAttribute(TABLE_NAME, "DespatchID")>
+        <RadPropertyKey(TABLE_NAME, "DespatchID")>
         Public Property DespatchId(Optional ByVal arithOperator As String = OpEquals) As Integer
             Get
                 Return GetFilterValue(TABLE_NAME, "DespatchID", 0)

@@ -173,7 +173,7 @@ Public Class vw_BatchSummaryReceiptedWaste
         ''' </summary>
         <Torvovia.Interfaces.RadPropertyKey(TABLE_NAME, FieldNames.BatchId)>
         <DisplayName("False")>
-        Default Public Property BatchId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property BatchId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' The third argument is the fallback, so a getter returning 0 cannot be told
                 ' apart from a filter actually set to 0. The same holds for vbNullString and

@@ -88,7 +88,7 @@ Public Class vw_ContainerLoadoutSheet
 
     <System.ComponentModel.DisplayName("False")> _
     <RadPropertyKey(TABLE_NAME, "OrderID")> _
-    Default Public Property OrderId(Optional arithOperator As String = "=") As Integer
+    Public Property OrderId(Optional arithOperator As String = "=") As Integer
       Get
         ' The fallback passed here is 0, the same value an explicit OrderId filter of 0 would
         ' hold.

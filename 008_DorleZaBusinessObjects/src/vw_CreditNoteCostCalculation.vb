@@ -175,7 +175,7 @@ Public Class vw_CreditNoteCostCalculation
         ''' </summary>
         <DisplayName("False")> _
         <RadPropertyKey(TABLE_NAME, FieldNames.PalletId)> _
-        Default Public Property PalletId(Optional arithOperator As String = "=") As Integer
+        Public Property PalletId(Optional arithOperator As String = "=") As Integer
             Get
                 ' A third argument of 0 goes to every Integer getter. The Decimal and Date
                 ' getters pass 0D and Nothing instead.

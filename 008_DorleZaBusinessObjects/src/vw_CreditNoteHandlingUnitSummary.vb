@@ -210,7 +210,7 @@ Public Class vw_CreditNoteHandlingUnitSummary
 		''' </summary>
 		<DisplayName("False")>
 		<RadPropertyKey(TABLE_NAME, "CreditNoteID")>
-		Default Public Property CreditNoteId(Optional ByVal arithOperator As String = "=") As Integer
+		Public Property CreditNoteId(Optional ByVal arithOperator As String = "=") As Integer
 			Get
 				Return GetFilterValue(Of Integer)(TABLE_NAME, "CreditNoteID", 0)
 			End Get

@@ -420,7 +420,7 @@ Public Class vw_CreditNotePalletSummary
 #Region "Properties Declarations"
 
         <System.ComponentModel.DisplayName("False")> _
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CreditNoteId)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CreditNoteId)> _
         Public Property CreditNoteId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' The operator argument is ignored by the getter. The value is read by table and
@@ -443,7 +443,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CreditRef)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CreditRef)> _
         Public Property CreditRef(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CreditRef, "")
@@ -455,7 +455,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CreditDate)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CreditDate)> _
         Public Property CreditDate(Optional ByVal arithOperator As String = "=") As Date
             Get
                 ' CDate(Nothing) is the default Date value, midnight on 1 January of year 1.
@@ -474,7 +474,7 @@ Public Class vw_CreditNotePalletSummary
             SetDateRange(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CreditDate, fromDate, toDate)
         End Sub
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.OrderId)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.OrderId)> _
         Public Property OrderId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return Me.GetFilterValue(Of Integer)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.OrderId, 0)
@@ -493,7 +493,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.OrderNumber)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.OrderNumber)> _
         Public Property OrderNumber(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.OrderNumber, "")
@@ -503,7 +503,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.PoNumber)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.PoNumber)> _
         Public Property PoNumber(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.PoNumber, "")
@@ -513,7 +513,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.OrderTypeId)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.OrderTypeId)> _
         Public Property OrderTypeId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return Me.GetFilterValue(Of Integer)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.OrderTypeId, 0)
@@ -532,7 +532,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CreditRate)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CreditRate)> _
         Public Property CreditRate(Optional ByVal arithOperator As String = "=") As Decimal
             Get
                 Return Me.GetFilterValue(Of Decimal)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CreditRate, 0)
@@ -542,7 +542,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.Quantity)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.Quantity)> _
         Public Property Quantity(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return Me.GetFilterValue(Of Integer)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.Quantity, 0)
@@ -552,7 +552,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.Total)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.Total)> _
         Public Property Total(Optional ByVal arithOperator As String = "=") As Decimal
             Get
                 Return Me.GetFilterValue(Of Decimal)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.Total, 0)
@@ -562,7 +562,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.ProductNumber)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.ProductNumber)> _
         Public Property ProductNumber(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.ProductNumber, "")
@@ -572,7 +572,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.ProductDescription)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.ProductDescription)> _
         Public Property ProductDescription(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.ProductDescription, "")
@@ -582,7 +582,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SpecGstApplicable)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SpecGstApplicable)> _
         Public Property SpecGstApplicable(Optional ByVal arithOperator As String = "=") As Boolean
             Get
                 ' Boolean filters are sent as DbType.Boolean; the getter passes False as its last
@@ -594,7 +594,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceId)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceId)> _
         Public Property SourceId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return Me.GetFilterValue(Of Integer)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceId, 0)
@@ -613,7 +613,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceCode)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceCode)> _
         Public Property SourceCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceCode, "")
@@ -623,7 +623,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceDescription)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceDescription)> _
         Public Property SourceDescription(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceDescription, "")
@@ -633,7 +633,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CustomerGroupCode)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CustomerGroupCode)> _
         Public Property CustomerGroupCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CustomerGroupCode, "")
@@ -643,7 +643,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CustomerGroupDescription)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CustomerGroupDescription)> _
         Public Property CustomerGroupDescription(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CustomerGroupDescription, "")
@@ -653,7 +653,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceStreetNo)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceStreetNo)> _
         Public Property SourceStreetNo(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceStreetNo, "")
@@ -663,7 +663,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceRoad)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceRoad)> _
         Public Property SourceRoad(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceRoad, "")
@@ -673,7 +673,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceSuburb)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceSuburb)> _
         Public Property SourceSuburb(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceSuburb, "")
@@ -683,7 +683,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceCity)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceCity)> _
         Public Property SourceCity(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceCity, "")
@@ -693,7 +693,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceCountry)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceCountry)> _
         Public Property SourceCountry(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceCountry, "")
@@ -703,7 +703,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourcePostCode)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourcePostCode)> _
         Public Property SourcePostCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourcePostCode, "")
@@ -713,7 +713,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationCode)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationCode)> _
         Public Property DestinationCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationCode, "")
@@ -723,7 +723,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationDescription)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationDescription)> _
         Public Property DestinationDescription(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationDescription, "")
@@ -733,7 +733,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationStreetNo)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationStreetNo)> _
         Public Property DestinationStreetNo(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationStreetNo, "")
@@ -743,7 +743,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationRoad)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationRoad)> _
         Public Property DestinationRoad(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationRoad, "")
@@ -753,7 +753,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationSuburb)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationSuburb)> _
         Public Property DestinationSuburb(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationSuburb, "")
@@ -763,7 +763,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationCity)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationCity)> _
         Public Property DestinationCity(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationCity, "")
@@ -773,7 +773,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationCountry)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationCountry)> _
         Public Property DestinationCountry(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationCountry, "")
@@ -783,7 +783,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationPostCode)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationPostCode)> _
         Public Property DestinationPostCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationPostCode, "")
@@ -793,7 +793,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.TransportCompanyCode)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.TransportCompanyCode)> _
         Public Property TransportCompanyCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.TransportCompanyCode, "")
@@ -803,7 +803,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.TransportCompanyDescription)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.TransportCompanyDescription)> _
         Public Property TransportCompanyDescription(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.TransportCompanyDescription, "")
@@ -813,7 +813,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.EntityAddressId)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.EntityAddressId)> _
         Public Property EntityAddressId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return Me.GetFilterValue(Of Integer)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.EntityAddressId, 0)
@@ -832,7 +832,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DeletedDate)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DeletedDate)> _
         Public Property DeletedDate(Optional ByVal arithOperator As String = "=") As Date
             Get
                 Return Me.GetFilterValue(Of Date)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DeletedDate, CDate(Nothing))
@@ -845,7 +845,7 @@ Public Class vw_CreditNotePalletSummary
             SetDateRange(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DeletedDate, fromDate, toDate)
         End Sub
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.PackagingChargesApplicable)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.PackagingChargesApplicable)> _
         Public Property PackagingChargesApplicable(Optional ByVal arithOperator As String = "=") As Boolean
             Get
                 Return Me.GetFilterValue(Of Boolean)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.PackagingChargesApplicable, False)
@@ -855,7 +855,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.ExchequerCode)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.ExchequerCode)> _
         Public Property ExchequerCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.ExchequerCode, "")
@@ -865,7 +865,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CurrencyCode)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CurrencyCode)> _
         Public Property CurrencyCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CurrencyCode, "")
@@ -875,7 +875,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CreditExchangeRate)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CreditExchangeRate)> _
         Public Property CreditExchangeRate(Optional ByVal arithOperator As String = "=") As Decimal
             Get
                 Return Me.GetFilterValue(Of Decimal)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CreditExchangeRate, 0)
@@ -885,7 +885,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.GstApplicable)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.GstApplicable)> _
         Public Property GstApplicable(Optional ByVal arithOperator As String = "=") As Boolean
             Get
                 Return Me.GetFilterValue(Of Boolean)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.GstApplicable, False)
@@ -895,7 +895,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CreditTypeDescription)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CreditTypeDescription)> _
         Public Property CreditTypeDescription(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CreditTypeDescription, "")
@@ -905,7 +905,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.MarketerCode)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.MarketerCode)> _
         Public Property MarketerCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.MarketerCode, "")
@@ -915,7 +915,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.MarketerDescription)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.MarketerDescription)> _
         Public Property MarketerDescription(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.MarketerDescription, "")
@@ -925,7 +925,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationRegion)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationRegion)> _
         Public Property DestinationRegion(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.DestinationRegion, "")
@@ -935,7 +935,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceRegion)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceRegion)> _
         Public Property SourceRegion(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceRegion, "")
@@ -945,7 +945,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.QuantityReturned)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.QuantityReturned)> _
         Public Property QuantityReturned(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return Me.GetFilterValue(Of Integer)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.QuantityReturned, 0)
@@ -955,7 +955,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.QuantityCharged)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.QuantityCharged)> _
         Public Property QuantityCharged(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return Me.GetFilterValue(Of Integer)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.QuantityCharged, 0)
@@ -965,7 +965,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.ExternalProductCode)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.ExternalProductCode)> _
         Public Property ExternalProductCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.ExternalProductCode, "")
@@ -975,7 +975,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.InternalProductDescription)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.InternalProductDescription)> _
         Public Property InternalProductDescription(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.InternalProductDescription, "")
@@ -985,7 +985,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.PaymentTermsId)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.PaymentTermsId)> _
         Public Property PaymentTermsId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return Me.GetFilterValue(Of Integer)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.PaymentTermsId, 0)
@@ -1004,7 +1004,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.PaymentTermsText)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.PaymentTermsText)> _
         Public Property PaymentTermsText(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.PaymentTermsText, "")
@@ -1014,7 +1014,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.PaymentTermsNumberOfDays)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.PaymentTermsNumberOfDays)> _
         Public Property PaymentTermsNumberOfDays(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return Me.GetFilterValue(Of Integer)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.PaymentTermsNumberOfDays, 0)
@@ -1024,7 +1024,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.ChepDocketNumber)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.ChepDocketNumber)> _
         Public Property ChepDocketNumber(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.ChepDocketNumber, "")
@@ -1034,7 +1034,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.Docket2)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.Docket2)> _
         Public Property Docket2(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.Docket2, "")
@@ -1044,7 +1044,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.Docket3)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.Docket3)> _
         Public Property Docket3(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.Docket3, "")
@@ -1054,7 +1054,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CustomerPackingNumber)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CustomerPackingNumber)> _
         Public Property CustomerPackingNumber(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.CustomerPackingNumber, "")
@@ -1064,7 +1064,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.EstimatedArrivalDate)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.EstimatedArrivalDate)> _
         Public Property EstimatedArrivalDate(Optional ByVal arithOperator As String = "=") As Date
             Get
                 Return Me.GetFilterValue(Of Date)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.EstimatedArrivalDate, CDate(Nothing))
@@ -1077,7 +1077,7 @@ Public Class vw_CreditNotePalletSummary
             SetDateRange(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.EstimatedArrivalDate, fromDate, toDate)
         End Sub
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceFacilityCode)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceFacilityCode)> _
         Public Property SourceFacilityCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SourceFacilityCode, "")
@@ -1087,7 +1087,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SupplierModuleId)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SupplierModuleId)> _
         Public Property SupplierModuleId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return Me.GetFilterValue(Of Integer)(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.SupplierModuleId, 0)
@@ -1106,7 +1106,7 @@ Public Class vw_CreditNotePalletSummary
             End Set
         End Property
 
-        <Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.OrderSupplierModule)> _
+        <Torvovia.Interfaces.RadPropertyKey(vw_CreditNotePalletSummary.TABLE_NAME, FieldNames.OrderSupplierModule)> _
         Public Property OrderSupplierModule(Optional ByVal arithOperator As String = "=") As String
             Get
                 ' The field key here is the name with spaces, the same value GetPropertysFieldName

@@ -197,7 +197,7 @@ Public Class vw_CustomFileExportSaleInvoice
         ''' because it has a parameter. So args("=") = "123" sets the OrderNumber filter.
         ''' </summary>
         <DisplayName("False"), RadPropertyKey(TABLE_NAME, FieldNames.OrderNumber)>
-        Default Public Property OrderNumber(Optional ByVal arithOperator As String = "=") As String
+        Public Property OrderNumber(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.OrderNumber, "")
             End Get

@@ -409,12 +409,18 @@ Partial Public Class vw_CustomLabelData
         End Property
 
         ''' <summary>
-        ''' IpNumber has no setter, so through this class it can be read but never set as a filter.
+        ''' Reads and sets the IpNumber filter.
         ''' </summary>
-        Public ReadOnly Property IpNumber(Optional arithOperator As String = "=") As String
+        Public Property IpNumber(Optional arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_CustomLabelData.TABLE_NAME, "IpNumber", "")
             End Get
+            Set(ByVal Value As String)
+                ' AnsiString sends the value as a non-Unicode string parameter, so characters
+                ' outside the database code page may not compare as typed. All the text filters in
+                ' this class use the same type.
+                MyBase.SetFilter(TABLE_NAME, "IpNumber", DbType.AnsiString, Value, arithOperator)
+            End Set
         End Property
 #End Region
     End Class

@@ -9,21 +9,6 @@ Partial Public Class vw_CustomLabelData
         Inherits BaseFilterArguments
 
         ''' <summary>
-        ''' Filter arguments for the vw_CustomLabelData view. Each property passes the view's column
-        ''' name and a DbType to the base class, with an optional comparison operator that defaults
-        ''' to "=". IpNumber is write-only, so this filter cannot be read back through this class,
-        ''' unlike the other text columns.
-        ''' </summary>
-        Public WriteOnly Property IpNumber(Optional ByVal arithOperator As String = "=") As String
-            Set(ByVal Value As String)
-                ' AnsiString sends the value as a non-Unicode string parameter, so characters
-                ' outside the database code page may not compare as typed. All the text filters in
-                ' this class use the same type.
-                MyBase.SetFilter(TABLE_NAME, "IpNumber", DbType.AnsiString, Value, arithOperator)
-            End Set
-        End Property
-
-        ''' <summary>
         ''' The operator argument only matters when setting. The getter ignores it because the
         ''' lookup uses only table and column, so HarvestDate("&gt;") and HarvestDate("=") read the
         ''' same stored value.

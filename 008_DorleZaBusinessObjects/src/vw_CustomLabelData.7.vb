@@ -17,18 +17,6 @@ Partial Public Class vw_CustomLabelData
 #Region "Properties"
 
 
-        ''' <summary>
-        ''' Each property here maps one view column to a filter. The setter stores the value
-        ''' with the operator given, which defaults to "=". The getter reads the stored value
-        ''' back. Getters never use arithOperator, so reading with a different operator returns
-        ''' the same value. String fields are sent as DbType.AnsiString, which is non-Unicode
-        ''' text.
-        ''' </summary>
-        Public WriteOnly Property SmutCertNumber(Optional ByVal arithOperator As String = "=") As String
-            Set(ByVal value As String)
-                SetFilter(TABLE_NAME, "SMUTCertNumber", DbType.AnsiString, value, arithOperator)
-            End Set
-        End Property
         Public Property PrintingStation(Optional ByVal arithOperator As String = "=") As String
             Get
                 ' The fallback argument is "". An empty result alone does not show whether the
@@ -485,14 +473,19 @@ Partial Public Class vw_CustomLabelData
             End Set
         End Property
         ''' <summary>
-        ''' This property is read-only and there is no setter for OrderlineProductOf in this
-        ''' class. The getter can only report a filter placed under this table and column by
-        ''' other code. Its arithOperator argument is ignored.
+        ''' The getter reports the filter placed under this table and column. Its arithOperator
+        ''' argument is ignored.
         ''' </summary>
-        Public ReadOnly Property OrderlineProductOf(Optional ByVal arithOperator As String = "=") As String
+        Public Property OrderlineProductOf(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(TABLE_NAME, "OrderlineProductOf", "")
             End Get
+            Set(ByVal Value As String)
+                ' DbType.AnsiString sends the value as a non-Unicode string parameter. Characters
+                ' outside the database code page may be altered in that conversion. Every string
+                ' filter in this class uses this type, so a new one should match.
+                SetFilter(TABLE_NAME, FieldNames.OrderlineProductOf, DbType.AnsiString, Value, arithOperator)
+            End Set
         End Property
 #End Region
 

@@ -7,21 +7,6 @@ Partial Public Class vw_CustomLabelData
         Inherits BaseFilterArguments
 
         ''' <summary>
-        ''' Unlike the other filters in this class, this one is write-only: it can be set, but its
-        ''' value can't be read back through FilterArguments. The operator defaults to "=". A caller
-        ''' can pass another one, e.g. OrderlineProductOf("&lt;&gt;") = value, and it goes to
-        ''' SetFilter unchanged.
-        ''' </summary>
-        Public WriteOnly Property OrderlineProductOf(Optional ByVal arithOperator As String = "=") As String
-            Set(ByVal Value As String)
-                ' DbType.AnsiString sends the value as a non-Unicode string parameter. Characters
-                ' outside the database code page may be altered in that conversion. Every string
-                ' filter in this class uses this type, so a new one should match.
-                SetFilter(TABLE_NAME, FieldNames.OrderlineProductOf, DbType.AnsiString, Value, arithOperator)
-            End Set
-        End Property
-
-        ''' <summary>
         ''' 4c code with logo on label
         ''' </summary>
         Public Property FruitLabelCode(Optional ByVal arithOperator As String = "=") As String

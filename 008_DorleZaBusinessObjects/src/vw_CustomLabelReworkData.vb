@@ -485,7 +485,7 @@ Public Class vw_CustomLabelReworkData
         ''' even though nothing on that line names PackNumber.
         ''' </summary>
         <IndexerName("PackNumber"), DisplayName("False"), RadPropertyKey("vw_CustomLabelReworkData", "PackNumber")>
-        Default Public Property PackNumber(Optional ByVal arithOperator As String = "=") As String
+        Public Property PackNumber(Optional ByVal arithOperator As String = "=") As String
             Get
                 ' The third argument is the default handed to GetFilterValue. Here it is "" for
                 ' text, 0 for numbers and Date.MinValue for dates.

@@ -586,16 +586,6 @@ Partial Public Class vw_CustomPalletCardData
         End Property
 
         Private Const PARAMETER_WeightOrQuantity As String = "WeightOrQuantity"
-        ''' <summary>
-        ''' Read-only, and this class has no setter for it. The arithOperator argument is never used
-        ''' here. When nothing is stored under the key, Nothing converts to 0 for a Decimal, so the
-        ''' getter returns 0.
-        ''' </summary>
-        Public ReadOnly Property WeightOrQuantity(Optional ByVal arithOperator As String = "=") As Decimal
-            Get
-                Return GetFilterValue(Of Decimal)(TABLE_NAME, PARAMETER_WeightOrQuantity, Nothing)
-            End Get
-        End Property
 
     End Class
 

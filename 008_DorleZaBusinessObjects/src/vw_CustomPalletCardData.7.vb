@@ -1028,20 +1028,6 @@ Partial Public Class vw_CustomPalletCardData
 
 #Region " GtinRawPackrun Filters "
 
-    ''' <summary>
-    ''' This property has a getter only, so no filter on "GTINRawPackrun" can be set through it. The
-    ''' operator argument has no effect because the getter never passes it on.
-    ''' </summary>
-    Public ReadOnly Property GtinRawPackrun(Optional ByVal arithOperator As String = "=") As String
-      Get
-        ' The column string is "GTINRawPackrun", cased differently from the property name. Keep
-        ' the string as the view spells it.
-        Return GetFilterValue(Of String)(vw_CustomPalletCardData.TABLE_NAME, 
-                                         "GTINRawPackrun", 
-                                         "")
-      End Get
-    End Property
-
 #End Region
 
 #End Region

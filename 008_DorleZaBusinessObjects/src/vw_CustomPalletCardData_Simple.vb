@@ -8,7 +8,7 @@ Partial Public Class vw_CustomPalletCardData
         ''' </summary>
         <System.ComponentModel.DisplayName("False")> _
         <Torvovia.Interfaces.RadPropertyKey("vw_CustomPalletCardData", "PalletId")> _
-         Default Public Property PalletId(Optional ByVal arithOperator As String = "=") As Integer
+         Public Property PalletId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' The arithOperator argument is used only by the setter. Reading returns the
                 ' stored value whatever operator is passed. Because this is the Default property,

@@ -374,7 +374,7 @@ Public Class vw_CustomPalletCardReceiptDetailData
         ''' </summary>
         <System.ComponentModel.DisplayName("False")>
         <RadPropertyKey(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PalletNumber")>
-        Default Public Property PalletNumber(Optional ByVal arithOperator As String = "=") As String
+        Public Property PalletNumber(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return CStr(GetFilterValue(of String)(vw_CustomPalletCardReceiptDetailData.TABLE_NAME, "PalletNumber", ""))
             End Get

@@ -251,7 +251,7 @@ Public Class vw_DalrovelPaymentAdvice
 		''' </summary>
 		<RadPropertyKey(vw_DalrovelPaymentAdvice.TABLE_NAME, "PaymentRunID")> _
 		<DisplayName("False")> _
-		Default Property PaymentRunId(Optional ByVal arithOperator As String = "=") As Integer
+		Property PaymentRunId(Optional ByVal arithOperator As String = "=") As Integer
 			Get
 				' The column string is "PaymentRunID", not the property name;
 				' GetPropertysFieldName and FieldNames use the same spelling. Only this getter

@@ -156,7 +156,7 @@ Public Class vw_DebitNotePackPalletSummary
         ''' </summary>
         <RadPropertyKey(TABLE_NAME, "Pallet")> _
         <DisplayName("False")> _
-        Default Public Property Pallet(Optional ByVal arithOperator As String = "=") As String
+        Public Property Pallet(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(TABLE_NAME, "Pallet", String.Empty)
             End Get

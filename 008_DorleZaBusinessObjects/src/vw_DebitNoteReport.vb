@@ -256,7 +256,7 @@ Partial Public Class vw_DebitNoteReport
         ''' <remarks></remarks>
         <RadPropertyKey("vw_DebitNoteReport", "DebitNoteID")> _
          <DisplayName("False")> _
-        Default Public Property DebitNoteId(Optional ByVal arithOperator As String = "=") As Int32
+        Public Property DebitNoteId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 ' The Default modifier makes this the default property of FilterArguments, so
                 ' args("<") = 5 is shorthand for args.DebitNoteId("<") = 5. VB allows Default

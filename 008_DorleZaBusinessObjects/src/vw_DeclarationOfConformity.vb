@@ -146,7 +146,7 @@ Public Class vw_DeclarationOfConformity
         ''' </summary>
         <System.ComponentModel.DisplayName("False")>
         <RadPropertyKey("vw_DeclarationOfConformity", "DespatchRef")>
-        Default Public Property DespatchRef(Optional arithOperator As String = "=") As String
+        Public Property DespatchRef(Optional arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(vw_DeclarationOfConformity.TABLE_NAME, "DespatchRef", "")
             End Get

@@ -105,7 +105,7 @@ Public Class vw_DeclarationOfConformityGeneric
 		''' </summary>
 		<System.ComponentModel.DisplayName("False")>
 		<RadPropertyKey("vw_DeclarationOfConformityGeneric", "OrderID")>
-		Default Property OrderId(Optional arithOperator As String = "=") As Integer
+		Property OrderId(Optional arithOperator As String = "=") As Integer
 			Get
 				Return GetFilterValue(Of Integer)(TABLE_NAME, "OrderID", 0)
 			End Get

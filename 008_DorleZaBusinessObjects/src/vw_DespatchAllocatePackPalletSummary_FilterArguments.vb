@@ -20,7 +20,7 @@ Partial Public Class vw_DespatchAllocatePackPalletSummary
         ''' </summary>
         <DisplayName("False")>
         <RadPropertyKey(vw_DespatchAllocatePackPalletSummary.TABLE_NAME, FieldNames.DespatchId)>
-        Default Public Property DespatchId(Optional arithOperator As String = "=") As Integer
+        Public Property DespatchId(Optional arithOperator As String = "=") As Integer
             Get
                 ' 0 is the fallback passed in, so reading 0 cannot tell an unset filter from a
                 ' filter on 0. The same holds for "", DateTime.MinValue and False in the

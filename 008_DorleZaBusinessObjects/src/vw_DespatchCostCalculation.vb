@@ -184,7 +184,7 @@ Public Class vw_DespatchCostCalculation
 
         <System.ComponentModel.DisplayName("False")> _
         <RadPropertyKey("vw_DespatchCostCalculation", "PalletId")> _
-        Default Public Property PalletId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property PalletId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' The operator argument is only used by the setter, and reading ignores it. The
                 ' last argument is returned when no PalletId filter is set, so an unset filter and

@@ -205,7 +205,7 @@ Public Class vw_DespatchDocsView
         ''' the ShipStreetNum condition.
         ''' </summary>
         <DisplayName("False"), RadPropertyKey("vw_DespatchDocsView", "ShipStreetNum")>
-        Default Public Property [ShipStreetNum](Optional ByVal arithOperator As String = "=") As String
+        Public Property [ShipStreetNum](Optional ByVal arithOperator As String = "=") As String
             Get
                 ' The getter ignores arithOperator and reads back the stored value whatever
                 ' operator was used to set it, falling back to "" when none is stored.

@@ -228,7 +228,7 @@ Public Class vw_DespatchInvoicePackagingSummary
 
         <System.ComponentModel.DisplayName("False")>
         <RadPropertyKey("vw_DespatchInvoicePackagingSummary", "DespatchID")>
-        Public Default Property DespatchId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property DespatchId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "DespatchID", 0)
             End Get

@@ -229,7 +229,7 @@ Public Class vw_DespatchList
 		''' </summary>
 		''' <remarks>int maps to System.Int32</remarks>
 		<DisplayName("False")>
-		<RadPropertyKeyAttribute(TABLE_NAME, FieldNames.DespatchId)>
+		<RadPropertyKey(TABLE_NAME, FieldNames.DespatchId)>
 		Public Property DespatchId(Optional arithOperator As String = "=") As Integer
 			Get
 				' 0 is passed as the default value for this read. The other getters pass "",

@@ -247,7 +247,7 @@ Public Class vw_DespatchPackPalletSummary
         ''' </summary>
         <RadPropertyKey(TABLE_NAME, FieldNames.DespatchId)>
         <System.ComponentModel.DisplayName("False")>
-        Default Property DespatchId(Optional ByVal arithOperator As String = "=") As Integer
+        Property DespatchId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.DespatchId, 0)
             End Get

@@ -307,7 +307,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.PalletId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(TABLE_NAME, FieldNames.PalletId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.PalletId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -317,7 +317,7 @@ Imports System.Reflection
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.PalletId)> _
         Public WriteOnly Property PalletIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(TABLE_NAME, FieldNames.PalletId, Data.DbType.Int32, value, arithOperator, "PalletIds", "PalletIds")
+                SetFilter(TABLE_NAME, FieldNames.PalletId, Global.System.Data.DbType.Int32, value, arithOperator, "PalletIds", "PalletIds")
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.ProductId)> _
@@ -326,13 +326,13 @@ Imports System.Reflection
                 Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.ProductId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(TABLE_NAME, FieldNames.ProductId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.ProductId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.ProductId)> _
         Public WriteOnly Property ProductIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(TABLE_NAME, FieldNames.ProductId, Data.DbType.Int32, value, arithOperator, "ProductIds", "ProductIds")
+                SetFilter(TABLE_NAME, FieldNames.ProductId, Global.System.Data.DbType.Int32, value, arithOperator, "ProductIds", "ProductIds")
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.SupplierId)> _
@@ -341,13 +341,13 @@ Imports System.Reflection
                 Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.SupplierId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(TABLE_NAME, FieldNames.SupplierId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.SupplierId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.SupplierId)> _
         Public WriteOnly Property SupplierIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(TABLE_NAME, FieldNames.SupplierId, Data.DbType.Int32, value, arithOperator, "SupplierIds", "SupplierIds")
+                SetFilter(TABLE_NAME, FieldNames.SupplierId, Global.System.Data.DbType.Int32, value, arithOperator, "SupplierIds", "SupplierIds")
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.PalletStatusId)> _
@@ -356,13 +356,13 @@ Imports System.Reflection
                 Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.PalletStatusId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(TABLE_NAME, FieldNames.PalletStatusId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.PalletStatusId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.PalletStatusId)> _
         Public WriteOnly Property PalletStatusIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(TABLE_NAME, FieldNames.PalletStatusId, Data.DbType.Int32, value, arithOperator, "PalletStatusIds", "PalletStatusIds")
+                SetFilter(TABLE_NAME, FieldNames.PalletStatusId, Global.System.Data.DbType.Int32, value, arithOperator, "PalletStatusIds", "PalletStatusIds")
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.PackStatusId)> _
@@ -371,13 +371,13 @@ Imports System.Reflection
                 Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.PackStatusId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(TABLE_NAME, FieldNames.PackStatusId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.PackStatusId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.PackStatusId)> _
         Public WriteOnly Property PackStatusIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(TABLE_NAME, FieldNames.PackStatusId, Data.DbType.Int32, value, arithOperator, "PackStatusIds", "PackStatusIds")
+                SetFilter(TABLE_NAME, FieldNames.PackStatusId, Global.System.Data.DbType.Int32, value, arithOperator, "PackStatusIds", "PackStatusIds")
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.PackDay)> _
@@ -386,7 +386,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of Date)(TABLE_NAME, FieldNames.PackDay, Date.MinValue)
             End Get
             Set(ByVal value As Date)
-                SetFilter(TABLE_NAME, FieldNames.PackDay, Data.DbType.DateTime, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.PackDay, Global.System.Data.DbType.DateTime, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -402,7 +402,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of Date)(TABLE_NAME, FieldNames.HarvestDay, Date.MinValue)
             End Get
             Set(ByVal value As Date)
-                SetFilter(TABLE_NAME, FieldNames.HarvestDay, Data.DbType.DateTime, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.HarvestDay, Global.System.Data.DbType.DateTime, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -418,7 +418,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of Date)(TABLE_NAME, FieldNames.BestBeforeDay, Date.MinValue)
             End Get
             Set(ByVal value As Date)
-                SetFilter(TABLE_NAME, FieldNames.BestBeforeDay, Data.DbType.DateTime, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.BestBeforeDay, Global.System.Data.DbType.DateTime, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -434,7 +434,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.PalletNumber, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(TABLE_NAME, FieldNames.PalletNumber, Data.DbType.String, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.PalletNumber, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.PalletTypeDescription)> _
@@ -443,7 +443,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.PalletTypeDescription, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(TABLE_NAME, FieldNames.PalletTypeDescription, Data.DbType.String, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.PalletTypeDescription, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.PalletFacility)> _
@@ -452,7 +452,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.PalletFacility, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(TABLE_NAME, FieldNames.PalletFacility, Data.DbType.String, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.PalletFacility, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.MixedMaterial)> _
@@ -461,7 +461,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of Boolean)(TABLE_NAME, FieldNames.MixedMaterial, False)
             End Get
             Set(ByVal value As Boolean)
-                SetFilter(TABLE_NAME, FieldNames.MixedMaterial, Data.DbType.Boolean, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.MixedMaterial, Global.System.Data.DbType.Boolean, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.PalletStatusDescription)> _
@@ -470,7 +470,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.PalletStatusDescription, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(TABLE_NAME, FieldNames.PalletStatusDescription, Data.DbType.String, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.PalletStatusDescription, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.PackId)> _
@@ -479,13 +479,13 @@ Imports System.Reflection
                 Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.PackId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(TABLE_NAME, FieldNames.PackId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.PackId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.PackId)> _
         Public WriteOnly Property PackIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(TABLE_NAME, FieldNames.PackId, Data.DbType.Int32, value, arithOperator, "PackIds", "PackIds")
+                SetFilter(TABLE_NAME, FieldNames.PackId, Global.System.Data.DbType.Int32, value, arithOperator, "PackIds", "PackIds")
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.PackNumber)> _
@@ -494,7 +494,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.PackNumber, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(TABLE_NAME, FieldNames.PackNumber, Data.DbType.String, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.PackNumber, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.PackedOnDate)> _
@@ -503,7 +503,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of Date)(TABLE_NAME, FieldNames.PackedOnDate, Date.MinValue)
             End Get
             Set(ByVal value As Date)
-                SetFilter(TABLE_NAME, FieldNames.PackedOnDate, Data.DbType.DateTime, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.PackedOnDate, Global.System.Data.DbType.DateTime, value, arithOperator)
             End Set
         End Property
         Public Sub PackedOnDateRangeSet(fromDate As Date, toDate As Date)
@@ -515,7 +515,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of Date)(TABLE_NAME, FieldNames.BestBeforeDate, Date.MinValue)
             End Get
             Set(ByVal value As Date)
-                SetFilter(TABLE_NAME, FieldNames.BestBeforeDate, Data.DbType.DateTime, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.BestBeforeDate, Global.System.Data.DbType.DateTime, value, arithOperator)
             End Set
         End Property
         Public Sub BestBeforeDateRangeSet(fromDate As Date, toDate As Date)
@@ -527,7 +527,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of Date)(TABLE_NAME, FieldNames.HarvestDate, Date.MinValue)
             End Get
             Set(ByVal value As Date)
-                SetFilter(TABLE_NAME, FieldNames.HarvestDate, Data.DbType.DateTime, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.HarvestDate, Global.System.Data.DbType.DateTime, value, arithOperator)
             End Set
         End Property
         Public Sub HarvestDateRangeSet(fromDate As Date, toDate As Date)
@@ -539,7 +539,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.PackProductCode, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(TABLE_NAME, FieldNames.PackProductCode, Data.DbType.String, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.PackProductCode, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.PackProductDescription)> _
@@ -548,7 +548,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.PackProductDescription, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(TABLE_NAME, FieldNames.PackProductDescription, Data.DbType.String, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.PackProductDescription, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.PlantingCode)> _
@@ -557,7 +557,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.PlantingCode, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(TABLE_NAME, FieldNames.PlantingCode, Data.DbType.String, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.PlantingCode, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.BatchCode)> _
@@ -566,7 +566,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.BatchCode, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(TABLE_NAME, FieldNames.BatchCode, Data.DbType.String, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.BatchCode, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.Supplier)> _
@@ -575,7 +575,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.Supplier, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(TABLE_NAME, FieldNames.Supplier, Data.DbType.String, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.Supplier, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.HandlingUnitDescription)> _
@@ -584,7 +584,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.HandlingUnitDescription, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(TABLE_NAME, FieldNames.HandlingUnitDescription, Data.DbType.String, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.HandlingUnitDescription, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.ProductSizeDescription)> _
@@ -593,7 +593,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.ProductSizeDescription, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(TABLE_NAME, FieldNames.ProductSizeDescription, Data.DbType.String, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.ProductSizeDescription, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -606,7 +606,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of Decimal)(TABLE_NAME, FieldNames.Weight, 0D)
             End Get
             Set(ByVal value As Decimal)
-                SetFilter(TABLE_NAME, FieldNames.Weight, Data.DbType.Decimal, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.Weight, Global.System.Data.DbType.Decimal, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.VarietyCode)> _
@@ -615,7 +615,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.VarietyCode, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(TABLE_NAME, FieldNames.VarietyCode, Data.DbType.String, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.VarietyCode, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.HandlingUnitCode)> _
@@ -624,7 +624,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.HandlingUnitCode, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(TABLE_NAME, FieldNames.HandlingUnitCode, Data.DbType.String, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.HandlingUnitCode, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.ProductSizeCode)> _
@@ -633,7 +633,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.ProductSizeCode, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(TABLE_NAME, FieldNames.ProductSizeCode, Data.DbType.String, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.ProductSizeCode, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.GradeCode)> _
@@ -642,7 +642,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.GradeCode, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(TABLE_NAME, FieldNames.GradeCode, Data.DbType.String, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.GradeCode, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.FacilityId)> _
@@ -651,13 +651,13 @@ Imports System.Reflection
                 Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.FacilityId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(TABLE_NAME, FieldNames.FacilityId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.FacilityId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.FacilityId)> _
         Public WriteOnly Property FacilityIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(TABLE_NAME, FieldNames.FacilityId, Data.DbType.Int32, value, arithOperator, "FacilityIds", "FacilityIds")
+                SetFilter(TABLE_NAME, FieldNames.FacilityId, Global.System.Data.DbType.Int32, value, arithOperator, "FacilityIds", "FacilityIds")
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.PalletTypeId)> _
@@ -666,13 +666,13 @@ Imports System.Reflection
                 Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.PalletTypeId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(TABLE_NAME, FieldNames.PalletTypeId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.PalletTypeId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.PalletTypeId)> _
         Public WriteOnly Property PalletTypeIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(TABLE_NAME, FieldNames.PalletTypeId, Data.DbType.Int32, value, arithOperator, "PalletTypeIds", "PalletTypeIds")
+                SetFilter(TABLE_NAME, FieldNames.PalletTypeId, Global.System.Data.DbType.Int32, value, arithOperator, "PalletTypeIds", "PalletTypeIds")
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.BrandId)> _
@@ -681,13 +681,13 @@ Imports System.Reflection
                 Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.BrandId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(TABLE_NAME, FieldNames.BrandId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.BrandId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.BrandId)> _
         Public WriteOnly Property BrandIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(TABLE_NAME, FieldNames.BrandId, Data.DbType.Int32, value, arithOperator, "BrandIds", "BrandIds")
+                SetFilter(TABLE_NAME, FieldNames.BrandId, Global.System.Data.DbType.Int32, value, arithOperator, "BrandIds", "BrandIds")
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.GradeId)> _
@@ -696,13 +696,13 @@ Imports System.Reflection
                 Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.GradeId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(TABLE_NAME, FieldNames.GradeId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.GradeId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.GradeId)> _
         Public WriteOnly Property GradeIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(TABLE_NAME, FieldNames.GradeId, Data.DbType.Int32, value, arithOperator, "GradeIds", "GradeIds")
+                SetFilter(TABLE_NAME, FieldNames.GradeId, Global.System.Data.DbType.Int32, value, arithOperator, "GradeIds", "GradeIds")
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.VarietyId)> _
@@ -711,13 +711,13 @@ Imports System.Reflection
                 Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.VarietyId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(TABLE_NAME, FieldNames.VarietyId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.VarietyId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.VarietyId)> _
         Public WriteOnly Property VarietyIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(TABLE_NAME, FieldNames.VarietyId, Data.DbType.Int32, value, arithOperator, "VarietyIds", "VarietyIds")
+                SetFilter(TABLE_NAME, FieldNames.VarietyId, Global.System.Data.DbType.Int32, value, arithOperator, "VarietyIds", "VarietyIds")
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.HandlingUnitId)> _
@@ -726,13 +726,13 @@ Imports System.Reflection
                 Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.HandlingUnitId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(TABLE_NAME, FieldNames.HandlingUnitId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.HandlingUnitId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.HandlingUnitId)> _
         Public WriteOnly Property HandlingUnitIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(TABLE_NAME, FieldNames.HandlingUnitId, Data.DbType.Int32, value, arithOperator, "HandlingUnitIds", "HandlingUnitIds")
+                SetFilter(TABLE_NAME, FieldNames.HandlingUnitId, Global.System.Data.DbType.Int32, value, arithOperator, "HandlingUnitIds", "HandlingUnitIds")
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.ProductSizeId)> _
@@ -741,13 +741,13 @@ Imports System.Reflection
                 Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.ProductSizeId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(TABLE_NAME, FieldNames.ProductSizeId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.ProductSizeId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.ProductSizeId)> _
         Public WriteOnly Property ProductSizeIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(TABLE_NAME, FieldNames.ProductSizeId, Data.DbType.Int32, value, arithOperator, "ProductSizeIds", "ProductSizeIds")
+                SetFilter(TABLE_NAME, FieldNames.ProductSizeId, Global.System.Data.DbType.Int32, value, arithOperator, "ProductSizeIds", "ProductSizeIds")
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.ProduceId)> _
@@ -756,13 +756,13 @@ Imports System.Reflection
                 Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.ProduceId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(TABLE_NAME, FieldNames.ProduceId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.ProduceId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.ProduceId)> _
         Public WriteOnly Property ProduceIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(TABLE_NAME, FieldNames.ProduceId, Data.DbType.Int32, value, arithOperator, "ProduceIds", "ProduceIds")
+                SetFilter(TABLE_NAME, FieldNames.ProduceId, Global.System.Data.DbType.Int32, value, arithOperator, "ProduceIds", "ProduceIds")
             End Set
         End Property
 
@@ -772,13 +772,13 @@ Imports System.Reflection
                 Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.GrowingMethodId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(TABLE_NAME, FieldNames.GrowingMethodId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.GrowingMethodId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.GrowingMethodId)> _
         Public WriteOnly Property GrowingMethodIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(TABLE_NAME, FieldNames.GrowingMethodId, Data.DbType.Int32, value, arithOperator, "GrowingMethodIds", "GrowingMethodIds")
+                SetFilter(TABLE_NAME, FieldNames.GrowingMethodId, Global.System.Data.DbType.Int32, value, arithOperator, "GrowingMethodIds", "GrowingMethodIds")
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.InwardsProduct)> _
@@ -787,7 +787,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of Boolean)(TABLE_NAME, FieldNames.InwardsProduct, False)
             End Get
             Set(ByVal value As Boolean)
-                SetFilter(TABLE_NAME, FieldNames.InwardsProduct, Data.DbType.Boolean, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.InwardsProduct, Global.System.Data.DbType.Boolean, value, arithOperator)
             End Set
         End Property
         <RadPropertyKey(vw_DespatchPartPalletAllocation.TABLE_NAME, vw_DespatchPartPalletAllocation.FieldNames.PartPallet)> _
@@ -796,7 +796,7 @@ Imports System.Reflection
                 Return GetFilterValue(Of Boolean)(TABLE_NAME, FieldNames.PartPallet, False)
             End Get
             Set(ByVal value As Boolean)
-                SetFilter(TABLE_NAME, FieldNames.PartPallet, Data.DbType.Boolean, value, arithOperator)
+                SetFilter(TABLE_NAME, FieldNames.PartPallet, Global.System.Data.DbType.Boolean, value, arithOperator)
             End Set
         End Property
 

@@ -165,7 +165,7 @@ Public Class vw_DespatchPickTicket
         ''' </summary>
         <System.ComponentModel.DisplayName("False")> _
         <Torvovia.Interfaces.RadPropertyKey(TABLE_NAME, "ShipStreetNum")> _
-		Default Public Property ShipStreetNum(Optional ByVal arithOperator As String = "=") As String
+		Public Property ShipStreetNum(Optional ByVal arithOperator As String = "=") As String
 			Get
 				Return GetFilterValue(Of String)(TABLE_NAME, "ShipStreetNum", "")
 			End Get

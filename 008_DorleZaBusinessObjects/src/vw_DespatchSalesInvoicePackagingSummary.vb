@@ -269,7 +269,7 @@ Public Class vw_DespatchSalesInvoicePackagingSummary
         ''' <param name="arithOperator">The arithmetic operator that you wish to use. These can be found in the ArithmeticOperator</param>
         <System.ComponentModel.DisplayName("False")>
         <RadPropertyKey("vw_DespatchSalesInvoicePackagingSummary", "DespatchID")>
-        Default Public Property DespatchId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property DespatchId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' Only this getter passes an explicit third argument of 0 to GetFilterValue. The
                 ' other getters use the two-argument form.

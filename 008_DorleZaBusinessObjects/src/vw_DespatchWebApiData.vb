@@ -385,7 +385,7 @@ Public Class vw_DespatchWebApiData
         ''' <remarks></remarks>
         <System.ComponentModel.DisplayName("False")>
         <RadPropertyKey("vw_DespatchWebApiData", "DespatchID")>
-        Default Public Property DespatchId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property DespatchId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' This is the class's default property, so indexing a filter object with an
                 ' operator sets a DespatchID filter. For example, args(">=") = 100 sets

@@ -314,7 +314,7 @@ Public Class [vw_DetailedSalesPivotReport]
       ''' </summary>
       <System.ComponentModel.DisplayName("False")>
       <RadPropertyKey("vw_DetailedSalesPivotReport", "DespatchID")>
-      Default Public Property DespatchId(Optional arithOperator As String = "=") As Integer
+      Public Property DespatchId(Optional arithOperator As String = "=") As Integer
          Get
             Return Me.GetFilterValue(Of Integer)(TABLE_NAME, "DespatchID", 0)
          End Get

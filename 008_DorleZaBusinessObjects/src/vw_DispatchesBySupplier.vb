@@ -106,7 +106,7 @@ Public Class vw_DispatchesBySupplier
         ''' Int32.MinValue.
         ''' </summary>
         <System.ComponentModel.DisplayName("False"), RadPropertyKey("vw_DispatchesBySupplier", "SupplierId")> _
-        Default Public Property SupplierId(Optional ByVal arithOperator As String = "=") As Int32
+        Public Property SupplierId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 Return GetFilterValue(TABLE_NAME, FieldNames.SupplierId, 0)
             End Get

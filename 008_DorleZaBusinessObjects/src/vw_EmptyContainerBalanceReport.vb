@@ -117,7 +117,7 @@ Imports System.ComponentModel
       ''' </summary>
       <DisplayName("False")>
       <RadPropertyKey(vw_EmptyContainerBalanceReport.TABLE_NAME, vw_EmptyContainerBalanceReport.FieldNames.EmptyContainerCode)>
-      Public Default Property EmptyContainerCode(Optional ByVal arithOperator As String = "=") As String
+      Public Property EmptyContainerCode(Optional ByVal arithOperator As String = "=") As String
         Get
           Return MyBase.GetFilterValue(Of String)(vw_EmptyContainerBalanceReport.TABLE_NAME, vw_EmptyContainerBalanceReport.FieldNames.EmptyContainerCode, "")
         End Get

@@ -43,7 +43,7 @@ Public Class vw_EmptyContainerInwardsReceiptedReport
         ''' This is the default property, so a filter can be set with indexer syntax. The operator
         ''' defaults to "=", and the getter passes 0 as its fallback value.
         ''' </summary>
-        <DisplayName("False"), RadPropertyKey(TABLE_NAME, FieldNames.InwardsReceiptId)> Default Public Property InwardsReceiptId(Optional ByVal arithOperator As String = "=") As Integer
+        <DisplayName("False"), RadPropertyKey(TABLE_NAME, FieldNames.InwardsReceiptId)> Public Property InwardsReceiptId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.InwardsReceiptId, 0)
             End Get

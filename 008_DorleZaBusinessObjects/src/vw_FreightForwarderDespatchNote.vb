@@ -13,7 +13,7 @@ Public Class vw_FreightForwarderDespatchNote
 
 #Region "Private Members"
     Private mSysArgs As ISystemArguments
-    Private mdbTransaction As Data.Common.DbTransaction
+    Private mdbTransaction As Global.System.Data.Common.DbTransaction
 #End Region
 
 #Region "Public Constants"

@@ -142,7 +142,7 @@ Public Class vw_GrowerPackingSummary
 
         <DisplayName("False")>
         <RadPropertyKey("vw_GrowerPackingSummary", "ProduceId")>
-        Default Public Property ProduceId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property ProduceId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return Me.GetFilterValue(Of Integer)(TABLE_NAME, "ProduceId", 0)
             End Get

@@ -136,7 +136,7 @@ Imports Torvovia.Core
             <RadPropertyKey(vw_GrowerReturnLinesPriced.TABLE_NAME,
                             "GrowerReturnId")>
             <DisplayName("False")>
-            Default Public Property GrowerReturnId(Optional ByVal arithOperator As String = "=") As Integer
+            Public Property GrowerReturnId(Optional ByVal arithOperator As String = "=") As Integer
                 Get
                     Return Me.GetFilterValue(Of Integer)(vw_GrowerReturnLinesPriced.TABLE_NAME, "GrowerReturnId", Nothing)
                 End Get

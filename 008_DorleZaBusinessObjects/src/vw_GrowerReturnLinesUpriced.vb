@@ -139,7 +139,7 @@ Public Class vw_GrowerReturnLinesUpriced
 
         <System.ComponentModel.DisplayName("False")>
         <Torvovia.Interfaces.RadPropertyKey("vw_GrowerReturnLinesUpriced", "Selected")>
-        Default Public Property Selected(Optional arithOperator As String = "=") As Boolean
+        Public Property Selected(Optional arithOperator As String = "=") As Boolean
             Get
                 Return Me.GetFilterValue(Of Boolean)(vw_GrowerReturnLinesUpriced.TABLE_NAME, "Selected", False)
             End Get

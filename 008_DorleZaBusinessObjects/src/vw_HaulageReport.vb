@@ -223,7 +223,7 @@ Public Class vw_HaulageReport
         ''' </summary>
         <DisplayName("False")>
         <RadPropertyKey(TABLE_NAME, "PONumber")>
-        Default Public Property PoNumber( _
+        Public Property PoNumber( _
             Optional ByVal arithOperator As String = "=" _
         ) As String
             Set(ByVal value As String)

@@ -123,7 +123,7 @@ Partial Public Class vw_HaulageReportActuals
         ''' </summary>
         <DisplayName("False")>
         <RadPropertyKey("vw_HaulageReportActuals", "PONumber")>
-        Default Property PoNumber(Optional ByVal arithOperator As String = "=") As String
+        Property PoNumber(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(TABLE_NAME, "PONumber", "")
             End Get

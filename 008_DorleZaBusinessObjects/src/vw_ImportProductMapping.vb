@@ -184,7 +184,7 @@ Public Class vw_ImportProductMapping
         ''' </summary>
         <DisplayName("False")> _
         <RadPropertyKey("vw_ImportProductMapping", "ProductId")> _
-        Default Public Property ProductId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property ProductId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' Each getter passes 0 (or "" for text columns) as the value to use when no filter
                 ' is stored, so a result of 0 cannot by itself show whether a filter on 0 was set.

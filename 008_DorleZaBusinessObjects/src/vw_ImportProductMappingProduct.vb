@@ -211,7 +211,7 @@ Public Class vw_ImportProductMappingProduct
 
         <DisplayName("False")>
         <RadPropertyKey(vw_ImportProductMappingProduct.TABLE_NAME, vw_ImportProductMappingProduct.FieldNames.ProductId)>
-        Default Public Property ProductId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property ProductId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' When no ProductId filter is set, the getter returns 0, the default passed to
                 ' GetFilterValue. A stored 0 and an absent filter therefore read the same.

@@ -188,7 +188,7 @@ Public Class vw_InstoreProductForPayPool
         ''' </summary>
         <System.ComponentModel.DisplayName("False")>
         <RadPropertyKey("vw_InstoreProductForPayPool", "Units Instore")>
-        Public Default Property UnitsInstore(Optional ByVal arithOperator As String = Torvovia.Core.FilterArgumentsHelper.EQUALS_OPERATOR) As Integer
+        Public Property UnitsInstore(Optional ByVal arithOperator As String = Torvovia.Core.FilterArgumentsHelper.EQUALS_OPERATOR) As Integer
             Get
                 Return MyClass.GetFilterValue(Of Integer)(vw_InstoreProductForPayPool.TABLE_NAME, vw_InstoreProductForPayPool.FieldNames.UnitsInstore)
             End Get

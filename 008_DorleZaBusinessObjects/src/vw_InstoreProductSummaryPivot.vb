@@ -330,7 +330,7 @@ Public Class vw_InstoreProductSummaryPivot
         ''' </summary>
         <RadPropertyKey(TABLE_NAME, "InwardsReceiptId"),
   System.ComponentModel.DisplayName("False")>
-        Default Public Property InwardsReceiptId(
+        Public Property InwardsReceiptId(
                   Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' Zero is passed as the default for an unset filter, so reading the value back

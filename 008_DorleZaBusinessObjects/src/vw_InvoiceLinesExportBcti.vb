@@ -92,7 +92,7 @@ Return Result
 
     <DisplayName("False")> _
     <RadPropertyKey("vw_InvoiceLinesExportBcti", "Id")> _
-    Default Public Property [Id](Optional ByVal arithOperator As String = "=") As Integer
+    Public Property [Id](Optional ByVal arithOperator As String = "=") As Integer
       Get
         ' Default property: filterArgs(">") = 5 sets an Id filter with the given operator. When no
         ' Id filter is set, the getter returns 0.

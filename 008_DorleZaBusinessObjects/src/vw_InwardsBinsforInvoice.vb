@@ -75,7 +75,7 @@ Public Class vw_InwardsBinsforInvoice
         ''' </summary>
         <RadPropertyKey(TABLE_NAME, FieldNames.PalletNumber)>
         <Global.System.ComponentModel.DisplayNameAttribute("False")>
-        Default Public Property PalletNumber(Optional arithOperator As String = "=") As String
+        Public Property PalletNumber(Optional arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(vw_InwardsBinsforInvoice.TABLE_NAME, FieldNames.PalletNumber, "")
             End Get

@@ -53,7 +53,7 @@ Public Class vw_InwardsReceiptBlockCodes
         ''' </summary>
         <RadPropertyKey(TABLE_NAME, FieldNames.BlockCode)>
         <Global.System.ComponentModel.DisplayNameAttribute("False")>
-        Default Public Property BlockCode(Optional arithOperator As String = "=") As String
+        Public Property BlockCode(Optional arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(vw_InwardsReceiptBlockCodes.TABLE_NAME, FieldNames.BlockCode, "")
             End Get

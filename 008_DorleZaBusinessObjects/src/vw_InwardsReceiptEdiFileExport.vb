@@ -243,7 +243,7 @@ Imports Torvovia.Core
         Inherits BaseFilterArguments
         <Global.System.ComponentModel.DisplayName("False")>
         <RadPropertyKey("vw_InwardsReceiptEdiFileExport", "BookingRefNo")>
-        Default Public Property BookingRefNo(Optional ByVal arithOperator As String = "=") As String
+        Public Property BookingRefNo(Optional ByVal arithOperator As String = "=") As String
             Get
                 ' The getter ignores arithOperator, so reading with any operator returns the
                 ' same stored value. The same holds for every getter in this class.

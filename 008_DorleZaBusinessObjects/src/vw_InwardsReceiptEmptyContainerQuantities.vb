@@ -56,7 +56,7 @@ Public Class vw_InwardsReceiptEmptyContainerQuantities
         ''' </summary>
         <RadPropertyKey(TABLE_NAME, FieldNames.SupplierId)>
         <Global.System.ComponentModel.DisplayNameAttribute("False")>
-        Default Public Property SupplierId(Optional arithOperator As String = "=") As Integer
+        Public Property SupplierId(Optional arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(vw_InwardsReceiptEmptyContainerQuantities.TABLE_NAME, FieldNames.SupplierId, 0)
             End Get

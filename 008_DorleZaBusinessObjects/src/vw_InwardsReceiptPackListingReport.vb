@@ -399,7 +399,7 @@ Public Class vw_InwardsReceiptPackListingReport
         ''' </summary>
         <DisplayName("False")> _
         <RadPropertyKey(TABLE_NAME, FieldNames.InwardsReceiptId)>
-        Default Public Property InwardsReceiptId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property InwardsReceiptId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' Zero is passed as the default. A read of 0 may therefore mean either no filter
                 ' or a filter on id 0. The same holds for every Integer getter in this class.

@@ -423,7 +423,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "InwardsReceiptId", 0)
             End Get
             Set(value As Integer)
-                SetFilter(TABLE_NAME, "InwardsReceiptId", Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, "InwardsReceiptId", Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -434,7 +434,7 @@ Public Class vw_InwardsReceiptReport
         ''' </summary>
         Public WriteOnly Property InwardsReceiptIds(Optional arithOperator As String = "=") As List(Of Integer)
             Set(value As List(Of Integer))
-                SetFilter(TABLE_NAME, "InwardsReceiptId", Data.DbType.Int32, value, arithOperator, "InwardsReceiptIds", "InwardsReceiptIds")
+                SetFilter(TABLE_NAME, "InwardsReceiptId", Global.System.Data.DbType.Int32, value, arithOperator, "InwardsReceiptIds", "InwardsReceiptIds")
             End Set
         End Property
 
@@ -446,7 +446,7 @@ Public Class vw_InwardsReceiptReport
                 ' AnsiString sends the value as a non-Unicode parameter. Characters outside
                 ' the database code page may not survive the conversion. Every String filter
                 ' in this class uses AnsiString.
-                SetFilter(TABLE_NAME, "InwardsReceiptNumber", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "InwardsReceiptNumber", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -460,7 +460,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of DateTime)(TABLE_NAME, "ReceiptedDate", DateTime.MinValue)
             End Get
             Set(value As DateTime)
-                SetFilter(TABLE_NAME, "ReceiptedDate", Data.DbType.DateTime, value, arithOperator)
+                SetFilter(TABLE_NAME, "ReceiptedDate", Global.System.Data.DbType.DateTime, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -476,7 +476,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "SupplierId", 0)
             End Get
             Set(value As Integer)
-                SetFilter(TABLE_NAME, "SupplierId", Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, "SupplierId", Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -485,7 +485,7 @@ Public Class vw_InwardsReceiptReport
         ''' </summary>
         Public WriteOnly Property SupplierIds(Optional arithOperator As String = "=") As List(Of Integer)
             Set(value As List(Of Integer))
-                SetFilter(TABLE_NAME, "SupplierId", Data.DbType.Int32, value, arithOperator, "SupplierIds", "SupplierIds")
+                SetFilter(TABLE_NAME, "SupplierId", Global.System.Data.DbType.Int32, value, arithOperator, "SupplierIds", "SupplierIds")
             End Set
         End Property
 
@@ -494,7 +494,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "SupplierCode", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "SupplierCode", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "SupplierCode", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -503,7 +503,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "SupplierDescription", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "SupplierDescription", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "SupplierDescription", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -512,7 +512,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "SourceFacilityId", 0)
             End Get
             Set(value As Integer)
-                SetFilter(TABLE_NAME, "SourceFacilityId", Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, "SourceFacilityId", Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -521,7 +521,7 @@ Public Class vw_InwardsReceiptReport
         ''' </summary>
         Public WriteOnly Property SourceFacilityIds(Optional arithOperator As String = "=") As List(Of Integer)
             Set(value As List(Of Integer))
-                SetFilter(TABLE_NAME, "SourceFacilityId", Data.DbType.Int32, value, arithOperator, "SourceFacilityIds", "SourceFacilityIds")
+                SetFilter(TABLE_NAME, "SourceFacilityId", Global.System.Data.DbType.Int32, value, arithOperator, "SourceFacilityIds", "SourceFacilityIds")
             End Set
         End Property
 
@@ -530,7 +530,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "SourceFacilityCode", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "SourceFacilityCode", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "SourceFacilityCode", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -539,7 +539,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "SourceFacilityDescription", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "SourceFacilityDescription", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "SourceFacilityDescription", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -548,7 +548,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "DestinationFacilityId", 0)
             End Get
             Set(value As Integer)
-                SetFilter(TABLE_NAME, "DestinationFacilityId", Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, "DestinationFacilityId", Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -557,7 +557,7 @@ Public Class vw_InwardsReceiptReport
         ''' </summary>
         Public WriteOnly Property DestinationFacilityIds(Optional arithOperator As String = "=") As List(Of Integer)
             Set(value As List(Of Integer))
-                SetFilter(TABLE_NAME, "DestinationFacilityId", Data.DbType.Int32, value, arithOperator, "DestinationFacilityIds", "DestinationFacilityIds")
+                SetFilter(TABLE_NAME, "DestinationFacilityId", Global.System.Data.DbType.Int32, value, arithOperator, "DestinationFacilityIds", "DestinationFacilityIds")
             End Set
         End Property
 
@@ -566,7 +566,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "DestinationFacilityCode", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "DestinationFacilityCode", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "DestinationFacilityCode", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -575,7 +575,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "DestinationFacilityDescription", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "DestinationFacilityDescription", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "DestinationFacilityDescription", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -584,7 +584,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "PalletId", 0)
             End Get
             Set(value As Integer)
-                SetFilter(TABLE_NAME, "PalletId", Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, "PalletId", Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -592,7 +592,7 @@ Public Class vw_InwardsReceiptReport
         ''' </summary>
         Public WriteOnly Property PalletIds(Optional arithOperator As String = "=") As List(Of Integer)
             Set(value As List(Of Integer))
-                SetFilter(TABLE_NAME, "PalletId", Data.DbType.Int32, value, arithOperator, "PalletIds", "PalletIds")
+                SetFilter(TABLE_NAME, "PalletId", Global.System.Data.DbType.Int32, value, arithOperator, "PalletIds", "PalletIds")
             End Set
         End Property
 
@@ -601,7 +601,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "PalletNumber", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "PalletNumber", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "PalletNumber", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -613,7 +613,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "Packs", 0)
             End Get
             Set(value As Integer)
-                SetFilter(TABLE_NAME, "Packs", Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, "Packs", Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
 
@@ -622,7 +622,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "BatchId", 0)
             End Get
             Set(value As Integer)
-                SetFilter(TABLE_NAME, "BatchId", Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, "BatchId", Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -630,7 +630,7 @@ Public Class vw_InwardsReceiptReport
         ''' </summary>
         Public WriteOnly Property BatchIds(Optional arithOperator As String = "=") As List(Of Integer)
             Set(value As List(Of Integer))
-                SetFilter(TABLE_NAME, "BatchId", Data.DbType.Int32, value, arithOperator, "BatchIds", "BatchIds")
+                SetFilter(TABLE_NAME, "BatchId", Global.System.Data.DbType.Int32, value, arithOperator, "BatchIds", "BatchIds")
             End Set
         End Property
 
@@ -639,7 +639,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "BatchCode", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "BatchCode", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "BatchCode", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -648,7 +648,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "PlantingId", 0)
             End Get
             Set(value As Integer)
-                SetFilter(TABLE_NAME, "PlantingId", Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, "PlantingId", Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -656,7 +656,7 @@ Public Class vw_InwardsReceiptReport
         ''' </summary>
         Public WriteOnly Property PlantingIds(Optional arithOperator As String = "=") As List(Of Integer)
             Set(value As List(Of Integer))
-                SetFilter(TABLE_NAME, "PlantingId", Data.DbType.Int32, value, arithOperator, "PlantingIds", "PlantingIds")
+                SetFilter(TABLE_NAME, "PlantingId", Global.System.Data.DbType.Int32, value, arithOperator, "PlantingIds", "PlantingIds")
             End Set
         End Property
 
@@ -665,7 +665,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "PlantingCode", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "PlantingCode", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "PlantingCode", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -674,7 +674,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "SupplierModuleId", 0)
             End Get
             Set(value As Integer)
-                SetFilter(TABLE_NAME, "SupplierModuleId", Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, "SupplierModuleId", Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -683,7 +683,7 @@ Public Class vw_InwardsReceiptReport
         ''' </summary>
         Public WriteOnly Property SupplierModuleIds(Optional arithOperator As String = "=") As List(Of Integer)
             Set(value As List(Of Integer))
-                SetFilter(TABLE_NAME, "SupplierModuleId", Data.DbType.Int32, value, arithOperator, "SupplierModuleIds", "SupplierModuleIds")
+                SetFilter(TABLE_NAME, "SupplierModuleId", Global.System.Data.DbType.Int32, value, arithOperator, "SupplierModuleIds", "SupplierModuleIds")
             End Set
         End Property
 
@@ -692,7 +692,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "SupplierModuleCode", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "SupplierModuleCode", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "SupplierModuleCode", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -701,7 +701,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "SupplierModuleDescription", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "SupplierModuleDescription", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "SupplierModuleDescription", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -710,7 +710,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "ProductId", 0)
             End Get
             Set(value As Integer)
-                SetFilter(TABLE_NAME, "ProductId", Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, "ProductId", Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -718,7 +718,7 @@ Public Class vw_InwardsReceiptReport
         ''' </summary>
         Public WriteOnly Property ProductIds(Optional arithOperator As String = "=") As List(Of Integer)
             Set(value As List(Of Integer))
-                SetFilter(TABLE_NAME, "ProductId", Data.DbType.Int32, value, arithOperator, "ProductIds", "ProductIds")
+                SetFilter(TABLE_NAME, "ProductId", Global.System.Data.DbType.Int32, value, arithOperator, "ProductIds", "ProductIds")
             End Set
         End Property
 
@@ -727,7 +727,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "ProductCode", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "ProductCode", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "ProductCode", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -736,7 +736,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "ProductDescription", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "ProductDescription", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "ProductDescription", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -745,7 +745,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "ProduceId", 0)
             End Get
             Set(value As Integer)
-                SetFilter(TABLE_NAME, "ProduceId", Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, "ProduceId", Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -753,7 +753,7 @@ Public Class vw_InwardsReceiptReport
         ''' </summary>
         Public WriteOnly Property ProduceIds(Optional arithOperator As String = "=") As List(Of Integer)
             Set(value As List(Of Integer))
-                SetFilter(TABLE_NAME, "ProduceId", Data.DbType.Int32, value, arithOperator, "ProduceIds", "ProduceIds")
+                SetFilter(TABLE_NAME, "ProduceId", Global.System.Data.DbType.Int32, value, arithOperator, "ProduceIds", "ProduceIds")
             End Set
         End Property
 
@@ -762,7 +762,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "ProduceCode", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "ProduceCode", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "ProduceCode", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -771,7 +771,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "ProduceDescription", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "ProduceDescription", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "ProduceDescription", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -784,7 +784,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of Decimal)(TABLE_NAME, "Weight", 0)
             End Get
             Set(value As Decimal)
-                SetFilter(TABLE_NAME, "Weight", Data.DbType.Decimal, value, arithOperator)
+                SetFilter(TABLE_NAME, "Weight", Global.System.Data.DbType.Decimal, value, arithOperator)
             End Set
         End Property
 
@@ -793,7 +793,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "InwardsReceiptTypeId", 0)
             End Get
             Set(value As Integer)
-                SetFilter(TABLE_NAME, "InwardsReceiptTypeId", Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, "InwardsReceiptTypeId", Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -802,7 +802,7 @@ Public Class vw_InwardsReceiptReport
         ''' </summary>
         Public WriteOnly Property InwardsReceiptTypeIds(Optional arithOperator As String = "=") As List(Of Integer)
             Set(value As List(Of Integer))
-                SetFilter(TABLE_NAME, "InwardsReceiptTypeId", Data.DbType.Int32, value, arithOperator, "InwardsReceiptTypeIds", "InwardsReceiptTypeIds")
+                SetFilter(TABLE_NAME, "InwardsReceiptTypeId", Global.System.Data.DbType.Int32, value, arithOperator, "InwardsReceiptTypeIds", "InwardsReceiptTypeIds")
             End Set
         End Property
 
@@ -811,7 +811,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "InwardsReceiptTypeDescription", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "InwardsReceiptTypeDescription", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "InwardsReceiptTypeDescription", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -820,7 +820,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "ReceiptedFromCode", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "ReceiptedFromCode", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "ReceiptedFromCode", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -829,7 +829,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "ReceiptedFromDescription", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "ReceiptedFromDescription", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "ReceiptedFromDescription", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -838,7 +838,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "Truck", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "Truck", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "Truck", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -847,7 +847,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "Driver", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "Driver", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "Driver", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -861,7 +861,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "PalletTypeID", 0)
             End Get
             Set(value As Integer)
-                SetFilter(TABLE_NAME, "PalletTypeID", Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, "PalletTypeID", Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -870,7 +870,7 @@ Public Class vw_InwardsReceiptReport
         ''' </summary>
         Public WriteOnly Property PalletTypeIds(Optional arithOperator As String = "=") As List(Of Integer)
             Set(value As List(Of Integer))
-                SetFilter(TABLE_NAME, "PalletTypeID", Data.DbType.Int32, value, arithOperator, "PalletTypeIds", "PalletTypeIds")
+                SetFilter(TABLE_NAME, "PalletTypeID", Global.System.Data.DbType.Int32, value, arithOperator, "PalletTypeIds", "PalletTypeIds")
             End Set
         End Property
 
@@ -879,7 +879,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "PalletTypeCode", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "PalletTypeCode", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "PalletTypeCode", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -888,7 +888,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "PalletTypeDescription", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "PalletTypeDescription", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "PalletTypeDescription", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -897,7 +897,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "ExternalLoadNumber", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "ExternalLoadNumber", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "ExternalLoadNumber", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -906,7 +906,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "IntendedRunTypeCode", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "IntendedRunTypeCode", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "IntendedRunTypeCode", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -915,7 +915,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "IntendedRunTypeDescription", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "IntendedRunTypeDescription", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "IntendedRunTypeDescription", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -924,7 +924,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "ExternalLoadRef", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "ExternalLoadRef", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "ExternalLoadRef", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -933,7 +933,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "CustomerCode", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "CustomerCode", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "CustomerCode", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -942,7 +942,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "CustomerDescription", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "CustomerDescription", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "CustomerDescription", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -951,7 +951,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "OutwardsOrderNumber", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "OutwardsOrderNumber", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "OutwardsOrderNumber", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -964,7 +964,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "OutwardsPO", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "OutwardsPO", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "OutwardsPO", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -977,7 +977,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of DateTime)(TABLE_NAME, "OrderDate", DateTime.MinValue)
             End Get
             Set(value As DateTime)
-                SetFilter(TABLE_NAME, "OrderDate", Data.DbType.DateTime, value, arithOperator)
+                SetFilter(TABLE_NAME, "OrderDate", Global.System.Data.DbType.DateTime, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -996,7 +996,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of DateTime)(TABLE_NAME, "DespatchDate", DateTime.MinValue)
             End Get
             Set(value As DateTime)
-                SetFilter(TABLE_NAME, "DespatchDate", Data.DbType.DateTime, value, arithOperator)
+                SetFilter(TABLE_NAME, "DespatchDate", Global.System.Data.DbType.DateTime, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -1011,7 +1011,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "PickRateId", 0)
             End Get
             Set(value As Integer)
-                SetFilter(TABLE_NAME, "PickRateId", Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, "PickRateId", Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -1019,7 +1019,7 @@ Public Class vw_InwardsReceiptReport
         ''' </summary>
         Public WriteOnly Property PickRateIds(Optional arithOperator As String = "=") As List(Of Integer)
             Set(value As List(Of Integer))
-                SetFilter(TABLE_NAME, "PickRateId", Data.DbType.Int32, value, arithOperator, "PickRateIds", "PickRateIds")
+                SetFilter(TABLE_NAME, "PickRateId", Global.System.Data.DbType.Int32, value, arithOperator, "PickRateIds", "PickRateIds")
             End Set
         End Property
 
@@ -1028,7 +1028,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "PickRateCode", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "PickRateCode", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "PickRateCode", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1037,7 +1037,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "PickRateDescription", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "PickRateDescription", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "PickRateDescription", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1046,7 +1046,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "PickRatePayrollCode", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "PickRatePayrollCode", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "PickRatePayrollCode", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1055,7 +1055,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "VarietyCode", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "VarietyCode", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "VarietyCode", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1064,7 +1064,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "TransportCompanyId", 0)
             End Get
             Set(value As Integer)
-                SetFilter(TABLE_NAME, "TransportCompanyId", Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, "TransportCompanyId", Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -1073,7 +1073,7 @@ Public Class vw_InwardsReceiptReport
         ''' </summary>
         Public WriteOnly Property TransportCompanyIds(Optional arithOperator As String = "=") As List(Of Integer)
             Set(value As List(Of Integer))
-                SetFilter(TABLE_NAME, "TransportCompanyId", Data.DbType.Int32, value, arithOperator, "TransportCompanyIds", "TransportCompanyIds")
+                SetFilter(TABLE_NAME, "TransportCompanyId", Global.System.Data.DbType.Int32, value, arithOperator, "TransportCompanyIds", "TransportCompanyIds")
             End Set
         End Property
 
@@ -1082,7 +1082,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "TransportCompanyDescription", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "TransportCompanyDescription", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "TransportCompanyDescription", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1091,7 +1091,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "TransportCompanyCode", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "TransportCompanyCode", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "TransportCompanyCode", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1104,7 +1104,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of DateTime)(TABLE_NAME, "HarvestEventDate", DateTime.MinValue)
             End Get
             Set(value As DateTime)
-                SetFilter(TABLE_NAME, "HarvestEventDate", Data.DbType.DateTime, value, arithOperator)
+                SetFilter(TABLE_NAME, "HarvestEventDate", Global.System.Data.DbType.DateTime, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -1122,7 +1122,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of DateTime)(TABLE_NAME, "PickDateStart", DateTime.MinValue)
             End Get
             Set(value As DateTime)
-                SetFilter(TABLE_NAME, "PickDateStart", Data.DbType.DateTime, value, arithOperator)
+                SetFilter(TABLE_NAME, "PickDateStart", Global.System.Data.DbType.DateTime, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -1140,7 +1140,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of DateTime)(TABLE_NAME, "PickDateEnd", DateTime.MinValue)
             End Get
             Set(value As DateTime)
-                SetFilter(TABLE_NAME, "PickDateEnd", Data.DbType.DateTime, value, arithOperator)
+                SetFilter(TABLE_NAME, "PickDateEnd", Global.System.Data.DbType.DateTime, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -1158,7 +1158,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "HarvestEventCode", 0)
             End Get
             Set(value As Integer)
-                SetFilter(TABLE_NAME, "HarvestEventCode", Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, "HarvestEventCode", Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
 
@@ -1171,7 +1171,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "SeasonCode", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "SeasonCode", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "SeasonCode", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1180,7 +1180,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "SeasonId", 0)
             End Get
             Set(value As Integer)
-                SetFilter(TABLE_NAME, "SeasonId", Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, "SeasonId", Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -1188,7 +1188,7 @@ Public Class vw_InwardsReceiptReport
         ''' </summary>
         Public WriteOnly Property SeasonIds(Optional arithOperator As String = "=") As List(Of Integer)
             Set(value As List(Of Integer))
-                SetFilter(TABLE_NAME, "SeasonId", Data.DbType.Int32, value, arithOperator, "SeasonIds", "SeasonIds")
+                SetFilter(TABLE_NAME, "SeasonId", Global.System.Data.DbType.Int32, value, arithOperator, "SeasonIds", "SeasonIds")
             End Set
         End Property
 
@@ -1201,7 +1201,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of Decimal)(TABLE_NAME, "TransportCost", 0)
             End Get
             Set(value As Decimal)
-                SetFilter(TABLE_NAME, "TransportCost", Data.DbType.Decimal, value, arithOperator)
+                SetFilter(TABLE_NAME, "TransportCost", Global.System.Data.DbType.Decimal, value, arithOperator)
             End Set
         End Property
 
@@ -1210,7 +1210,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "Voyage", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "Voyage", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "Voyage", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1219,7 +1219,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "BookingRefNo", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "BookingRefNo", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "BookingRefNo", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1232,7 +1232,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of DateTime)(TABLE_NAME, "EstimatedDepartureDate", DateTime.MinValue)
             End Get
             Set(value As DateTime)
-                SetFilter(TABLE_NAME, "EstimatedDepartureDate", Data.DbType.DateTime, value, arithOperator)
+                SetFilter(TABLE_NAME, "EstimatedDepartureDate", Global.System.Data.DbType.DateTime, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -1250,7 +1250,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of DateTime)(TABLE_NAME, "EstimatedArrivalDate", DateTime.MinValue)
             End Get
             Set(value As DateTime)
-                SetFilter(TABLE_NAME, "EstimatedArrivalDate", Data.DbType.DateTime, value, arithOperator)
+                SetFilter(TABLE_NAME, "EstimatedArrivalDate", Global.System.Data.DbType.DateTime, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -1268,7 +1268,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of DateTime)(TABLE_NAME, "AvailableDate", DateTime.MinValue)
             End Get
             Set(value As DateTime)
-                SetFilter(TABLE_NAME, "AvailableDate", Data.DbType.DateTime, value, arithOperator)
+                SetFilter(TABLE_NAME, "AvailableDate", Global.System.Data.DbType.DateTime, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -1282,7 +1282,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "ContainerReleaseNo", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "ContainerReleaseNo", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "ContainerReleaseNo", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1291,7 +1291,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "WaybillNumber", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "WaybillNumber", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "WaybillNumber", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1305,7 +1305,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of Decimal)(TABLE_NAME, "TemperatureSetting", 0)
             End Get
             Set(value As Decimal)
-                SetFilter(TABLE_NAME, "TemperatureSetting", Data.DbType.Decimal, value, arithOperator)
+                SetFilter(TABLE_NAME, "TemperatureSetting", Global.System.Data.DbType.Decimal, value, arithOperator)
             End Set
         End Property
 
@@ -1314,7 +1314,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of Decimal)(TABLE_NAME, "VentSetting", 0)
             End Get
             Set(value As Decimal)
-                SetFilter(TABLE_NAME, "VentSetting", Data.DbType.Decimal, value, arithOperator)
+                SetFilter(TABLE_NAME, "VentSetting", Global.System.Data.DbType.Decimal, value, arithOperator)
             End Set
         End Property
 
@@ -1323,7 +1323,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of Decimal)(TABLE_NAME, "HumiditySetting", 0)
             End Get
             Set(value As Decimal)
-                SetFilter(TABLE_NAME, "HumiditySetting", Data.DbType.Decimal, value, arithOperator)
+                SetFilter(TABLE_NAME, "HumiditySetting", Global.System.Data.DbType.Decimal, value, arithOperator)
             End Set
         End Property
 
@@ -1332,7 +1332,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "ContainerTypeCode", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "ContainerTypeCode", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "ContainerTypeCode", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1341,7 +1341,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "ContainerTypeDescription", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "ContainerTypeDescription", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "ContainerTypeDescription", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1350,7 +1350,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "VesselCode", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "VesselCode", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "VesselCode", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1359,7 +1359,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "VesselDescription", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "VesselDescription", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "VesselDescription", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1368,7 +1368,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "ShippingCompanyName", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "ShippingCompanyName", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "ShippingCompanyName", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1377,7 +1377,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "LoadPortCode", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "LoadPortCode", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "LoadPortCode", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1386,7 +1386,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "LoadPortDescription", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "LoadPortDescription", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "LoadPortDescription", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1395,7 +1395,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "DestinationPortCode", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "DestinationPortCode", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "DestinationPortCode", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1404,7 +1404,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "DestinationPortDescription", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "DestinationPortDescription", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "DestinationPortDescription", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1413,7 +1413,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "ShipmentTypeDescription", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "ShipmentTypeDescription", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "ShipmentTypeDescription", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1422,7 +1422,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "ShipmentTypeCode", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "ShipmentTypeCode", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "ShipmentTypeCode", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1431,7 +1431,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "ContainerNumber", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "ContainerNumber", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "ContainerNumber", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1444,7 +1444,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of DateTime)(TABLE_NAME, "CreatedDateTime", DateTime.MinValue)
             End Get
             Set(value As DateTime)
-                SetFilter(TABLE_NAME, "CreatedDateTime", Data.DbType.DateTime, value, arithOperator)
+                SetFilter(TABLE_NAME, "CreatedDateTime", Global.System.Data.DbType.DateTime, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -1462,7 +1462,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of Decimal)(TABLE_NAME, "TCE", 0)
             End Get
             Set(value As Decimal)
-                SetFilter(TABLE_NAME, "TCE", Data.DbType.Decimal, value, arithOperator)
+                SetFilter(TABLE_NAME, "TCE", Global.System.Data.DbType.Decimal, value, arithOperator)
             End Set
         End Property
 
@@ -1471,7 +1471,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "VarietyId", 0)
             End Get
             Set(value As Integer)
-                SetFilter(TABLE_NAME, "VarietyId", Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, "VarietyId", Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -1480,7 +1480,7 @@ Public Class vw_InwardsReceiptReport
         ''' </summary>
         Public WriteOnly Property VarietyIds(Optional arithOperator As String = "=") As List(Of Integer)
             Set(value As List(Of Integer))
-                SetFilter(TABLE_NAME, "VarietyId", Data.DbType.Int32, value, arithOperator, "VarietyIds", "VarietyIds")
+                SetFilter(TABLE_NAME, "VarietyId", Global.System.Data.DbType.Int32, value, arithOperator, "VarietyIds", "VarietyIds")
             End Set
         End Property
 
@@ -1489,7 +1489,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "SeedBatchId", 0)
             End Get
             Set(value As Integer)
-                SetFilter(TABLE_NAME, "SeedBatchId", Data.DbType.Int32, value, arithOperator)
+                SetFilter(TABLE_NAME, "SeedBatchId", Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
         ''' <summary>
@@ -1497,7 +1497,7 @@ Public Class vw_InwardsReceiptReport
         ''' </summary>
         Public WriteOnly Property SeedBatchIds(Optional arithOperator As String = "=") As List(Of Integer)
             Set(value As List(Of Integer))
-                SetFilter(TABLE_NAME, "SeedBatchId", Data.DbType.Int32, value, arithOperator, "SeedBatchIds", "SeedBatchIds")
+                SetFilter(TABLE_NAME, "SeedBatchId", Global.System.Data.DbType.Int32, value, arithOperator, "SeedBatchIds", "SeedBatchIds")
             End Set
         End Property
 
@@ -1506,7 +1506,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "SubVarietyCode", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "SubVarietyCode", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "SubVarietyCode", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1515,7 +1515,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "SubVarietyDescription", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "SubVarietyDescription", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "SubVarietyDescription", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1524,7 +1524,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "PickTypeCode", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "PickTypeCode", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "PickTypeCode", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1533,7 +1533,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "PickTypeDescription", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "PickTypeDescription", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "PickTypeDescription", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1542,7 +1542,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "ReceiptPickTypeCode", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "ReceiptPickTypeCode", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "ReceiptPickTypeCode", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1551,7 +1551,7 @@ Public Class vw_InwardsReceiptReport
                 Return GetFilterValue(Of String)(TABLE_NAME, "ReceiptPickTypeDescription", "")
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "ReceiptPickTypeDescription", Data.DbType.AnsiString, value, arithOperator)
+                SetFilter(TABLE_NAME, "ReceiptPickTypeDescription", Global.System.Data.DbType.AnsiString, value, arithOperator)
             End Set
         End Property
 
@@ -1907,7 +1907,7 @@ Public Class vw_InwardsReceiptReport
     ''' Stores both arguments as given, without checks. The transaction supplied here is then
     ''' used by every ListAsDataTable call made on this instance.
     ''' </summary>
-    Public Sub New(sysArgs As Torvovia.Interfaces.ISystemArguments, transaction As Data.Common.DbTransaction)
+    Public Sub New(sysArgs As Torvovia.Interfaces.ISystemArguments, transaction As Global.System.Data.Common.DbTransaction)
         mSysArgs = sysArgs
         mdbTransaction = transaction
     End Sub

@@ -25,7 +25,7 @@ Public Class vw_LastDespatchPalletForPack
 
         <DisplayName("False")> _
         <RadPropertyKey(TABLE_NAME, vw_LastDespatchPalletForPack.FieldNames.PackId)> _
-        Default Public Property PackId(Optional ByVal arithOperator As String = "=") As Int32
+        Public Property PackId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 ' The getter reads by the literal "PackId" while the setter uses
                 ' FieldNames.PackId, so the two must stay equal.

@@ -24,7 +24,7 @@ Public Class vw_LastProcessedPallets
 
         <DisplayName("False")> _
         <RadPropertyKey(TABLE_NAME, vw_LastProcessedPallets.FieldNames.PalletId)> _
-        Default Public Property PalletId(Optional ByVal arithOperator As String = "=") As Int32
+        Public Property PalletId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 ' Getters here read by literal names while setters use FieldNames constants, so
                 ' each pair must stay equal.

@@ -192,7 +192,7 @@ Imports System.Runtime.Serialization
         Inherits BaseFilterArguments
         <System.ComponentModel.DisplayName("False")>
         <RadPropertyKey(TABLE_NAME, "Id")>
-        Default Public Property Id(Optional arithOperator As String = "=") As Integer
+        Public Property Id(Optional arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "Id")
             End Get

@@ -14,7 +14,7 @@ Imports System.ComponentModel.DataAnnotations
 Public Class vw_MYOBAccountRightExportDebits
 
     Dim mSysArgs As ISystemArguments
-    Dim mdbTransaction As Data.Common.DbTransaction
+    Dim mdbTransaction As Global.System.Data.Common.DbTransaction
     ''' <summary>
     ''' Maps a filter property's name to the view column it filters on; ChargeMethodDate maps to
     ''' the column named Date. Any name not listed throws NotSupportedException, and that
@@ -139,7 +139,7 @@ Public Class vw_MYOBAccountRightExportDebits
 
             ' The Using block disposes the command once ExecuteDataTable returns. The empty
             ' field-list and order-by strings are passed through as they are.
-            Using cmd As Data.Common.DbCommand = CreateCommand(mSysArgs, mdbTransaction, filterArgs, SqlStatement, SqlWhere, SQLFieldsList, SQLOrderby)
+            Using cmd As Global.System.Data.Common.DbCommand = CreateCommand(mSysArgs, mdbTransaction, filterArgs, SqlStatement, SqlWhere, SQLFieldsList, SQLOrderby)
 
                 ListAsDataTable = ExecuteDataTable(mSysArgs, mdbTransaction, cmd)
 
@@ -158,7 +158,7 @@ Public Class vw_MYOBAccountRightExportDebits
     ''' The transaction is only stored and then passed to command creation and execution. This
     ''' class never commits, rolls back or disposes it, so the caller keeps ownership.
     ''' </summary>
-    Public Sub New(ByVal sysArgs As ISystemArguments, ByVal transaction As Data.Common.DbTransaction)
+    Public Sub New(ByVal sysArgs As ISystemArguments, ByVal transaction As Global.System.Data.Common.DbTransaction)
 
         mSysArgs = sysArgs
         mdbTransaction = transaction

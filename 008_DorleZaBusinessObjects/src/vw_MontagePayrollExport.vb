@@ -211,7 +211,7 @@ Public Class vw_MontagePayrollExport
         ''' </summary>
         <ComponentModel.DisplayName("False")>
         <RadPropertyKey(TABLE_NAME, FieldNames.PackId)>
-        Default Public Property PackId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property PackId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.PackId, 0)
             End Get

@@ -169,7 +169,7 @@ Public Class vw_NonOperationalCosts
         ''' </summary>
         <RadPropertyKey(TABLE_NAME, FieldNames.OperationalCostObjectTypeId)> _
         <DisplayName("False")> _
-        Default Public Overloads Property OperationalCostObjectTypeId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Overloads Property OperationalCostObjectTypeId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return Me.GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.OperationalCostObjectTypeId, 0)
             End Get

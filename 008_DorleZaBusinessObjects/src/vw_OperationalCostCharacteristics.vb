@@ -87,7 +87,7 @@ Public Class vw_OperationalCostCharacteristics
 
         <Torvovia.Interfaces.RadPropertyKey(TABLE_NAME, "OperationalCostCharacteristicId")> _
         <DisplayName("False")> _
-        Default Public Property OperationalCostCharacteristicId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property OperationalCostCharacteristicId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "OperationalCostCharacteristicId", 0)
             End Get

@@ -571,7 +571,7 @@ Public Class vw_OperationalCostReportDebits
 		''' </summary>
 		<System.ComponentModel.DisplayName("False")>
 		<RadPropertyKey("vw_OperationalCostReportDebits", "Type")>
-		Default Public Property [Type](Optional ByVal arithOperator As String = "=") As String
+		Public Property [Type](Optional ByVal arithOperator As String = "=") As String
 
 			Get
 				' The empty string is the default handed to GetFilterValue. The other getters pass

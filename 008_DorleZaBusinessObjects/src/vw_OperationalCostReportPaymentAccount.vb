@@ -142,7 +142,7 @@ Public Class vw_OperationalCostReportPaymentAccount
         ''' </summary>
         <System.ComponentModel.DisplayName("False")>
         <RadPropertyKey(TABLE_NAME, FieldNames.TypeId)>
-        Default Public Property TypeId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property TypeId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.TypeId, 0)
             End Get

@@ -288,7 +288,7 @@ End Function
            ''' </summary>
            <System.ComponentModel.DisplayName("False")>
            <RadPropertyKey("vw_OperationalCostReportPurchaseOrder", "Type")>
-           Public Default Property [Type](Optional ByVal arithOperator As String = "=") As String
+           Public Property [Type](Optional ByVal arithOperator As String = "=") As String
            Get
                ' The getter ignores arithOperator, as does every getter below. The operator only
                ' matters when setting a filter.

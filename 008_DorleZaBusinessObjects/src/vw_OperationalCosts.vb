@@ -308,7 +308,7 @@ Public Class vw_OperationalCosts
         ' Define filterable fields in the table (Descriptions are used as property descriptions)
         <Torvovia.Interfaces.RadPropertyKey(vw_OperationalCosts.TABLE_NAME, vw_OperationalCosts.FieldNames.OperationalCostObjectTypeId)>
         <DisplayName("False")>
-        Default Property OperationalCostObjectTypeId(Optional arithOperator As String = "=") As Integer
+        Property OperationalCostObjectTypeId(Optional arithOperator As String = "=") As Integer
             Get
                 ' OperationalCostObjectTypeId is the Default property of FilterArguments. An
                 ' index on an instance therefore addresses it: args(">") = 3 sets a

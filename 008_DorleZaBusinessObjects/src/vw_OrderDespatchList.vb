@@ -347,7 +347,7 @@ InvoiceApproval.InvoiceTypeId)", CInt(InvoiceTypeEnum.SalesInvoice))
 
 		<RadPropertyKey(vw_OrderDespatchList.TABLE_NAME, vw_OrderDespatchList.FieldNames.OrderId)>
 		<DisplayName("False")>
-		Default Public Property OrderId(Optional ByVal arithOperator As String = "=") As Int32
+		Public Property OrderId(Optional ByVal arithOperator As String = "=") As Int32
 			Get
 				Return GetFilterValue(Of Int32)(vw_OrderDespatchList.TABLE_NAME, vw_OrderDespatchList.FieldNames.OrderId, Nothing)
 			End Get

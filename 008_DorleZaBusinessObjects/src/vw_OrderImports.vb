@@ -154,7 +154,7 @@ Public Class vw_OrderImports
         ''' </summary>
         <RadPropertyKey(TABLE_NAME, FieldNames.OrderId)>
         <DisplayName("False")>
-        Default Public Property OrderId(Optional arithOperator As String = "=") As Integer
+        Public Property OrderId(Optional arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.OrderId, 0)
             End Get

@@ -92,7 +92,7 @@ Public Class vw_OrderProduceCodes
         ''' reads the ProduceDescription filter. The getter returns "" when no filter is set.
         ''' </summary>
         <RadPropertyKey(TABLE_NAME, FieldNames.ProduceDescription), DisplayName("False")>
-        Default Public Property ProduceDescription(Optional ByVal arithOperator As String = "=") As String
+        Public Property ProduceDescription(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return Me.GetFilterValue(Of String)(TABLE_NAME, FieldNames.ProduceDescription, "")
             End Get

@@ -185,11 +185,11 @@ Public Class vw_PackSeason
         Inherits Torvovia.Core.BaseFilterArguments
         <DisplayName("False")>
         <RadPropertyKey(TABLE_NAME, FieldNames.PackId)>
-        Public Property PackId(Optional ByVal arithOperator As String = "=") As [Integer]
+        Public Property PackId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of [Integer])(TABLE_NAME, FieldNames.PackId, 0)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.PackId, 0)
             End Get
-            Set(ByVal value As [Integer])
+            Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.PackId, DbType.Int32, value, arithOperator)
             End Set
         End Property
@@ -241,11 +241,11 @@ Public Class vw_PackSeason
         Public Sub BestBeforeDateRangeSet(fromDate As DateTime, toDate As DateTime)
             SetDateRange(TABLE_NAME, FieldNames.BestBeforeDate, fromDate, toDate)
         End Sub
-        Public Property PackStatusId(Optional ByVal arithOperator As String = "=") As [Integer]
+        Public Property PackStatusId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of [Integer])(TABLE_NAME, FieldNames.PackStatusId, 0)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.PackStatusId, 0)
             End Get
-            Set(ByVal value As [Integer])
+            Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.PackStatusId, DbType.Int32, value, arithOperator)
             End Set
         End Property
@@ -254,11 +254,11 @@ Public Class vw_PackSeason
                 SetFilter(TABLE_NAME, FieldNames.PackStatusId, DbType.Int32, value, arithOperator, "PackStatusIds", "PackStatusIds")
             End Set
         End Property
-        Public Property ProductId(Optional ByVal arithOperator As String = "=") As [Integer]
+        Public Property ProductId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of [Integer])(TABLE_NAME, FieldNames.ProductId, 0)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.ProductId, 0)
             End Get
-            Set(ByVal value As [Integer])
+            Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.ProductId, DbType.Int32, value, arithOperator)
             End Set
         End Property
@@ -267,11 +267,11 @@ Public Class vw_PackSeason
                 SetFilter(TABLE_NAME, FieldNames.ProductId, DbType.Int32, value, arithOperator, "ProductIds", "ProductIds")
             End Set
         End Property
-        Public Property PackJobId(Optional ByVal arithOperator As String = "=") As [Integer]
+        Public Property PackJobId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of [Integer])(TABLE_NAME, FieldNames.PackJobId, 0)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.PackJobId, 0)
             End Get
-            Set(ByVal value As [Integer])
+            Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.PackJobId, DbType.Int32, value, arithOperator)
             End Set
         End Property
@@ -280,11 +280,11 @@ Public Class vw_PackSeason
                 SetFilter(TABLE_NAME, FieldNames.PackJobId, DbType.Int32, value, arithOperator, "PackJobIds", "PackJobIds")
             End Set
         End Property
-        Public Property PlantingId(Optional ByVal arithOperator As String = "=") As [Integer]
+        Public Property PlantingId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of [Integer])(TABLE_NAME, FieldNames.PlantingId, 0)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.PlantingId, 0)
             End Get
-            Set(ByVal value As [Integer])
+            Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.PlantingId, DbType.Int32, value, arithOperator)
             End Set
         End Property
@@ -293,11 +293,11 @@ Public Class vw_PackSeason
                 SetFilter(TABLE_NAME, FieldNames.PlantingId, DbType.Int32, value, arithOperator, "PlantingIds", "PlantingIds")
             End Set
         End Property
-        Public Property PalletId(Optional ByVal arithOperator As String = "=") As [Integer]
+        Public Property PalletId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of [Integer])(TABLE_NAME, FieldNames.PalletId, 0)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.PalletId, 0)
             End Get
-            Set(ByVal value As [Integer])
+            Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.PalletId, DbType.Int32, value, arithOperator)
             End Set
         End Property
@@ -306,11 +306,11 @@ Public Class vw_PackSeason
                 SetFilter(TABLE_NAME, FieldNames.PalletId, DbType.Int32, value, arithOperator, "PalletIds", "PalletIds")
             End Set
         End Property
-        Public Property PackedOrderLineId(Optional ByVal arithOperator As String = "=") As [Integer]
+        Public Property PackedOrderLineId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of [Integer])(TABLE_NAME, FieldNames.PackedOrderLineId, 0)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.PackedOrderLineId, 0)
             End Get
-            Set(ByVal value As [Integer])
+            Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.PackedOrderLineId, DbType.Int32, value, arithOperator)
             End Set
         End Property
@@ -356,11 +356,11 @@ Public Class vw_PackSeason
                 SetFilter(TABLE_NAME, FieldNames.ConcurTimeStamp, DbType.Binary, value, arithOperator)
             End Set
         End Property
-        Public Property ReasonForLossId(Optional ByVal arithOperator As String = "=") As [Integer]
+        Public Property ReasonForLossId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of [Integer])(TABLE_NAME, FieldNames.ReasonForLossId, 0)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.ReasonForLossId, 0)
             End Get
-            Set(ByVal value As [Integer])
+            Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.ReasonForLossId, DbType.Int32, value, arithOperator)
             End Set
         End Property
@@ -401,11 +401,11 @@ Public Class vw_PackSeason
                 SetFilter(TABLE_NAME, FieldNames.Contract, DbType.Boolean, value, arithOperator)
             End Set
         End Property
-        Public Property FacilityId(Optional ByVal arithOperator As String = "=") As [Integer]
+        Public Property FacilityId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of [Integer])(TABLE_NAME, FieldNames.FacilityId, 0)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.FacilityId, 0)
             End Get
-            Set(ByVal value As [Integer])
+            Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.FacilityId, DbType.Int32, value, arithOperator)
             End Set
         End Property
@@ -422,11 +422,11 @@ Public Class vw_PackSeason
                 SetFilter(TABLE_NAME, FieldNames.Weight, DbType.Decimal, value, arithOperator)
             End Set
         End Property
-        Public Property BatchId(Optional ByVal arithOperator As String = "=") As [Integer]
+        Public Property BatchId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of [Integer])(TABLE_NAME, FieldNames.BatchId, 0)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.BatchId, 0)
             End Get
-            Set(ByVal value As [Integer])
+            Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.BatchId, DbType.Int32, value, arithOperator)
             End Set
         End Property
@@ -435,11 +435,11 @@ Public Class vw_PackSeason
                 SetFilter(TABLE_NAME, FieldNames.BatchId, DbType.Int32, value, arithOperator, "BatchIds", "BatchIds")
             End Set
         End Property
-        Public Property ReworkRunId(Optional ByVal arithOperator As String = "=") As [Integer]
+        Public Property ReworkRunId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of [Integer])(TABLE_NAME, FieldNames.ReworkRunId, 0)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.ReworkRunId, 0)
             End Get
-            Set(ByVal value As [Integer])
+            Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.ReworkRunId, DbType.Int32, value, arithOperator)
             End Set
         End Property
@@ -448,11 +448,11 @@ Public Class vw_PackSeason
                 SetFilter(TABLE_NAME, FieldNames.ReworkRunId, DbType.Int32, value, arithOperator, "ReworkRunIds", "ReworkRunIds")
             End Set
         End Property
-        Public Property PackrunQcLotId(Optional ByVal arithOperator As String = "=") As [Integer]
+        Public Property PackrunQcLotId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of [Integer])(TABLE_NAME, FieldNames.PackrunQcLotId, 0)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.PackrunQcLotId, 0)
             End Get
-            Set(ByVal value As [Integer])
+            Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.PackrunQcLotId, DbType.Int32, value, arithOperator)
             End Set
         End Property
@@ -480,11 +480,11 @@ Public Class vw_PackSeason
                 SetFilter(TABLE_NAME, FieldNames.ExternalPackNumber, DbType.AnsiString, value, arithOperator)
             End Set
         End Property
-        Public Property PickerId(Optional ByVal arithOperator As String = "=") As [Integer]
+        Public Property PickerId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of [Integer])(TABLE_NAME, FieldNames.PickerId, 0)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.PickerId, 0)
             End Get
-            Set(ByVal value As [Integer])
+            Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.PickerId, DbType.Int32, value, arithOperator)
             End Set
         End Property
@@ -501,11 +501,11 @@ Public Class vw_PackSeason
                 SetFilter(TABLE_NAME, FieldNames.PayrollExported, DbType.Boolean, value, arithOperator)
             End Set
         End Property
-        Public Property FieldPackQualityId(Optional ByVal arithOperator As String = "=") As [Integer]
+        Public Property FieldPackQualityId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of [Integer])(TABLE_NAME, FieldNames.FieldPackQualityId, 0)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.FieldPackQualityId, 0)
             End Get
-            Set(ByVal value As [Integer])
+            Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.FieldPackQualityId, DbType.Int32, value, arithOperator)
             End Set
         End Property
@@ -514,11 +514,11 @@ Public Class vw_PackSeason
                 SetFilter(TABLE_NAME, FieldNames.FieldPackQualityId, DbType.Int32, value, arithOperator, "FieldPackQualityIds", "FieldPackQualityIds")
             End Set
         End Property
-        Public Property PickRateId(Optional ByVal arithOperator As String = "=") As [Integer]
+        Public Property PickRateId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of [Integer])(TABLE_NAME, FieldNames.PickRateId, 0)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.PickRateId, 0)
             End Get
-            Set(ByVal value As [Integer])
+            Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.PickRateId, DbType.Int32, value, arithOperator)
             End Set
         End Property
@@ -538,11 +538,11 @@ Public Class vw_PackSeason
         Public Sub HarvestDateRangeSet(fromDate As DateTime, toDate As DateTime)
             SetDateRange(TABLE_NAME, FieldNames.HarvestDate, fromDate, toDate)
         End Sub
-        Public Property TempPalletId(Optional ByVal arithOperator As String = "=") As [Integer]
+        Public Property TempPalletId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of [Integer])(TABLE_NAME, FieldNames.TempPalletId, 0)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.TempPalletId, 0)
             End Get
-            Set(ByVal value As [Integer])
+            Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.TempPalletId, DbType.Int32, value, arithOperator)
             End Set
         End Property
@@ -554,19 +554,19 @@ Public Class vw_PackSeason
         ''' <summary>
         ''' An Integer column that, unlike the Integer id columns, has no list setter.
         ''' </summary>
-        Public Property SequenceNumber(Optional ByVal arithOperator As String = "=") As [Integer]
+        Public Property SequenceNumber(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of [Integer])(TABLE_NAME, FieldNames.SequenceNumber, 0)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.SequenceNumber, 0)
             End Get
-            Set(ByVal value As [Integer])
+            Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.SequenceNumber, DbType.Int32, value, arithOperator)
             End Set
         End Property
-        Public Property PrintingStationAreaId(Optional ByVal arithOperator As String = "=") As [Integer]
+        Public Property PrintingStationAreaId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of [Integer])(TABLE_NAME, FieldNames.PrintingStationAreaId, 0)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.PrintingStationAreaId, 0)
             End Get
-            Set(ByVal value As [Integer])
+            Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.PrintingStationAreaId, DbType.Int32, value, arithOperator)
             End Set
         End Property
@@ -575,11 +575,11 @@ Public Class vw_PackSeason
                 SetFilter(TABLE_NAME, FieldNames.PrintingStationAreaId, DbType.Int32, value, arithOperator, "PrintingStationAreaIds", "PrintingStationAreaIds")
             End Set
         End Property
-        Public Property PaymentPoolId(Optional ByVal arithOperator As String = "=") As [Integer]
+        Public Property PaymentPoolId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of [Integer])(TABLE_NAME, FieldNames.PaymentPoolId, 0)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.PaymentPoolId, 0)
             End Get
-            Set(ByVal value As [Integer])
+            Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.PaymentPoolId, DbType.Int32, value, arithOperator)
             End Set
         End Property
@@ -604,11 +604,11 @@ Public Class vw_PackSeason
                 SetFilter(TABLE_NAME, FieldNames.FairTrade, DbType.Boolean, value, arithOperator)
             End Set
         End Property
-        Public Property PaymentAccountId(Optional ByVal arithOperator As String = "=") As [Integer]
+        Public Property PaymentAccountId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of [Integer])(TABLE_NAME, FieldNames.PaymentAccountId, 0)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.PaymentAccountId, 0)
             End Get
-            Set(ByVal value As [Integer])
+            Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.PaymentAccountId, DbType.Int32, value, arithOperator)
             End Set
         End Property
@@ -617,11 +617,11 @@ Public Class vw_PackSeason
                 SetFilter(TABLE_NAME, FieldNames.PaymentAccountId, DbType.Int32, value, arithOperator, "PaymentAccountIds", "PaymentAccountIds")
             End Set
         End Property
-        Public Property SeasonId(Optional ByVal arithOperator As String = "=") As [Integer]
+        Public Property SeasonId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of [Integer])(TABLE_NAME, FieldNames.SeasonId, 0)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.SeasonId, 0)
             End Get
-            Set(ByVal value As [Integer])
+            Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, FieldNames.SeasonId, DbType.Int32, value, arithOperator)
             End Set
         End Property

@@ -145,7 +145,7 @@ Public Class vw_PackagingMaterialInventoryStocktakeReport
         ''' the PackagingMaterialInventoryId filter. The getter returns 0 when no filter is set.
         ''' </summary>
         <RadPropertyKey(TABLE_NAME, FieldNames.PackagingMaterialInventoryId), DisplayName("False")>
-        Default Public Property PackagingMaterialInventoryId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property PackagingMaterialInventoryId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return Me.GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.PackagingMaterialInventoryId, 0)
             End Get

@@ -91,7 +91,7 @@ Public Class vw_PackagingMaterialThresholdReport
         ''' </summary>
         <ComponentModel.DisplayName("False")>
         <RadPropertyKey("vw_PackagingMaterialThresholdReport", "PackagingMaterialCode")>
-        Default Public Overloads Property PackagingMaterialCode(Optional arithOperator As String = "=") As String
+        Public Overloads Property PackagingMaterialCode(Optional arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(TABLE_NAME, "PackagingMaterialCode", "")
             End Get

@@ -151,7 +151,7 @@ Public Class vw_PackagingMaterialTransactions
 #Region "    Column List Definition FilterArguments Class"
 
 	Public Class FilterArguments
-		Inherits BaseFilterArguments
+		Inherits Torvovia.Core.BaseFilterArguments
 
 		''' <summary>
 		''' As the Default property, this can be set through the object itself, for example
@@ -159,7 +159,7 @@ Public Class vw_PackagingMaterialTransactions
 		''' </summary>
 		<System.ComponentModel.DisplayName("False")>
 		<RadPropertyKey(TABLE_NAME, FieldNames.PackagingMaterialId)>
-		Default Public Property PackagingMaterialId(Optional ByVal arithOperator As String = "=") As Integer
+		Public Property PackagingMaterialId(Optional ByVal arithOperator As String = "=") As Integer
 			Get
 				' 0 is the fallback passed for the getter.
 				Return Me.GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.PackagingMaterialId, 0)

@@ -178,7 +178,7 @@ Public Class vw_PackagingPurchaseOrderReportData
         ''' the index is the operator string.
         ''' </summary>
         <System.ComponentModel.DisplayName("False"), RadPropertyKey("vw_PackagingPurchaseOrderReportData", "PackagingMaterialReceiptId")> _
-        Default Public Property PackagingMaterialReceiptId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property PackagingMaterialReceiptId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' 0 is passed as the fallback for this column. A held filter of 0 reads back
                 ' the same as that fallback.

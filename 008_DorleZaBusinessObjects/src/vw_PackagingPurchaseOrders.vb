@@ -321,7 +321,7 @@ Public Class vw_PackagingPurchaseOrders
         ''' </summary>
         <System.ComponentModel.DisplayName("False")>
         <RadPropertyKey(TABLE_NAME, FieldNames.PackagingPurchaseOrderId)>
-        Default Public Property PackagingPurchaseOrderId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property PackagingPurchaseOrderId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' The third argument is the Integer fallback handed to GetFilterValue. A filter
                 ' deliberately set to 0 may read back the same as one never set.

@@ -109,7 +109,7 @@ Public Class vw_PackrunInvoicePackaging
         ''' <value>The packrun identifier.</value>
         <System.ComponentModel.DisplayName("False")>
         <RadPropertyKey("vw_PackrunInvoicePackaging", "PackrunId")>
-        Default Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "PackrunId", 0)
             End Get

@@ -257,7 +257,7 @@ Public Class vw_PackrunInvoiceThroughputTippedPallet
         ''' </summary>
         <RadPropertyKey(TABLE_NAME, FieldNames.PackrunId)>
         <ComponentModel.DisplayName("False")>
-        Default Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' The getter ignores arithOperator and reads the stored value for the column,
                 ' with 0 as the fallback passed to GetFilterValue. The other getters follow

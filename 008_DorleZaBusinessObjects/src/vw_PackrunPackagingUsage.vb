@@ -93,8 +93,8 @@ Public Class vw_PackrunPackagingUsage
     Public Class FilterArguments : Inherits BaseFilterArguments
 
         <RadPropertyKey("vw_PackrunPackagingUsage", "FacilityId")>
-        <DisplayName(False)>
-        Default Public Property FacilityId(Optional ByVal arithOperator As String = "=") As Int32
+        <DisplayName("False")>
+        Public Property FacilityId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 Return GetFilterValue(Of Int32)(TABLE_NAME, "FacilityId", 0)
             End Get
@@ -113,7 +113,7 @@ Public Class vw_PackrunPackagingUsage
         End Property
 
         <RadPropertyKey("vw_PackrunPackagingUsage", "Quantity")>
-        <DisplayName(False)>
+        <DisplayName("False")>
         Public Property Quantity(Optional ByVal arithOperator As String = "=") As Decimal
             Get
                 Return GetFilterValue(Of Decimal)(TABLE_NAME, "Quantity")
@@ -127,7 +127,7 @@ Public Class vw_PackrunPackagingUsage
         ''' This id is typed Decimal, unlike the Int32 ids, so setting it sends a Decimal parameter.
         ''' </summary>
         <RadPropertyKey("vw_PackrunPackagingUsage", "PackagingMaterialId")>
-        <DisplayName(False)>
+        <DisplayName("False")>
         Public Property PackagingMaterialId(Optional ByVal arithOperator As String = "=") As Decimal
             Get
                 Return GetFilterValue(Of Decimal)(TABLE_NAME, "PackagingMaterialId")
@@ -138,7 +138,7 @@ Public Class vw_PackrunPackagingUsage
         End Property
 
         <RadPropertyKey("vw_PackrunPackagingUsage", "PackrunId")>
-        <DisplayName(False)>
+        <DisplayName("False")>
         Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 ' Reads and writes column "PackrunID", matching FieldNames.PackrunId rather than
@@ -159,7 +159,7 @@ Public Class vw_PackrunPackagingUsage
         End Property
 
         <RadPropertyKey("vw_PackrunPackagingUsage", "BatchTracking")>
-        <DisplayName(False)>
+        <DisplayName("False")>
         Public Property BatchTracking(Optional ByVal arithOperator As String = "=") As Boolean
             Get
                 Return GetFilterValue(Of Boolean)(TABLE_NAME, "BatchTracking")
@@ -170,7 +170,7 @@ Public Class vw_PackrunPackagingUsage
         End Property
 
         <RadPropertyKey("vw_PackrunPackagingUsage", "LocationTracking")>
-        <DisplayName(False)>
+        <DisplayName("False")>
         Public Property LocationTracking(Optional ByVal arithOperator As String = "=") As Boolean
             Get
                 Return GetFilterValue(Of Boolean)(TABLE_NAME, "LocationTracking")

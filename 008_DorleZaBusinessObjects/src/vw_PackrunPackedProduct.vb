@@ -87,8 +87,8 @@ Public Class vw_PackrunPackedProduct
     Public Class FilterArguments : Inherits BaseFilterArguments
 
         <RadPropertyKey("vw_PackrunPackedProduct", "PackrunId")>
-        <DisplayName(False)>
-        Default Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Int32
+        <DisplayName("False")>
+        Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 ' This view's column is "PackrunId", unlike "PackrunID" in the packaging usage
                 ' view.
@@ -108,7 +108,7 @@ Public Class vw_PackrunPackedProduct
         End Property
 
         <RadPropertyKey("vw_PackrunPackedProduct", "Weight")>
-        <DisplayName(False)>
+        <DisplayName("False")>
         Public Property Weight(Optional ByVal arithOperator As String = "=") As Decimal
             Get
                 Return GetFilterValue(Of Decimal)(TABLE_NAME, "Weight")
@@ -119,7 +119,7 @@ Public Class vw_PackrunPackedProduct
         End Property
 
         <RadPropertyKey("vw_PackrunPackedProduct", "Units")>
-        <DisplayName(False)>
+        <DisplayName("False")>
         Public Property Units(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 Return GetFilterValue(Of Int32)(TABLE_NAME, "Units")
@@ -130,7 +130,7 @@ Public Class vw_PackrunPackedProduct
         End Property
 
         <RadPropertyKey("vw_PackrunPackedProduct", "ProductId")>
-        <DisplayName(False)>
+        <DisplayName("False")>
         Public Property ProductId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 ' Reads and writes column "ProductID", matching FieldNames.ProductId.

@@ -137,7 +137,7 @@ Public Class vw_PalletListForReturn
 
         <System.ComponentModel.DisplayName("False")>
         <Torvovia.Interfaces.RadPropertyKey("vw_PalletListForReturn", "PalletId")>
-        Default Public Property PalletId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property PalletId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' The third argument is the default handed to GetFilterValue. For id properties it
                 ' is 0, for text it is "" and for InwardsProduct it is False.

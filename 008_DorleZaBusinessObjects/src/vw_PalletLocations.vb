@@ -114,7 +114,7 @@ Public Class vw_PalletLocations
         ''' </summary>
         <System.ComponentModel.DisplayName("False")>
         <Torvovia.Interfaces.RadPropertyKey(vw_PalletLocations.TABLE_NAME, FieldNames.PalletId)>
-        Default Public Property PalletId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property PalletId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' PalletId is the class's default property because of its optional operator
                 ' parameter. filter(">") = 10 therefore sets a PalletId filter with ">", and

@@ -210,7 +210,7 @@ Public Class vw_PalletPackDetail
             ''' </summary>
             <System.ComponentModel.DisplayName("False")>
             <RadPropertyKey("vw_PalletPackDetail", "PalletId")>
-            Default Public Property PalletId(Optional ByVal arithOperator As String = "=") As Integer
+            Public Property PalletId(Optional ByVal arithOperator As String = "=") As Integer
                 Get
                     ' The getter ignores arithOperator and reads the value stored for the column.
                     ' 0 is the default passed to GetFilterValue.

@@ -93,7 +93,7 @@ Public Class vw_PalletPackSummary
         ''' to SetFilter with the value. The getter's fallback is Nothing, which for Integer is
         ''' 0.
         ''' </summary>
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.PalletId)> <System.ComponentModel.DisplayName("False")> Public Property PalletId(Optional ByVal arithOperator As String = "=") As Integer
+        <RadPropertyKey(TABLE_NAME, FieldNames.PalletId)> <System.ComponentModel.DisplayName("False")> Public Property PalletId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return MyClass.GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.PalletId, Nothing)
             End Get

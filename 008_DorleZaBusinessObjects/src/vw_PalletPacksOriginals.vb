@@ -249,7 +249,7 @@ Public Class vw_PalletPacksOriginals
         ''' </summary>
         <RadPropertyKey(TABLE_NAME, "PackID")>
         <DisplayName("False")>
-        Default Public Property PackId(Optional arithOperator As String = "=") As Integer
+        Public Property PackId(Optional arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "PackID", 0)
             End Get

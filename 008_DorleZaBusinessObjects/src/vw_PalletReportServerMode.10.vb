@@ -12,19 +12,6 @@ Partial Public Class vw_PalletReportServerMode
 	Partial Public Class FilterArguments
 		Inherits BaseFilterArguments
 
-        ''' <summary>
-        ''' This property is write-only, unlike the other single-id filters here. Callers can set a
-        ''' sub-variety group filter but cannot read it back through this property.
-        ''' </summary>
-        Public WriteOnly Property SubVarietyGroupId(Optional ByVal arithOperator As String = "=") As Integer
-            Set(ByVal value As Integer)
-                ' arithOperator defaults to "=" and is passed through unchanged, so the caller
-                ' chooses the comparison. For example, SubVarietyGroupId(">=") = 5 asks for ids of
-                ' 5 and above.
-                SetFilter(TABLE_NAME, "SubVarietyGroupId", DbType.Int32, value, arithOperator)
-            End Set
-        End Property
-
         Public WriteOnly Property SubVarietyGroupIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
                 ' The list form filters the same SubVarietyGroupId column key as the single-value
@@ -504,13 +491,15 @@ Partial Public Class vw_PalletReportServerMode
         End Sub
 
         ''' <summary>
-        ''' This property only reads back a DespatchDate filter, with Date.MinValue passed as the
-        ''' fallback. The class offers no setter or range method for DespatchDate.
+        ''' The getter reads back a DespatchDate filter, with Date.MinValue passed as the fallback.
         ''' </summary>
-        Public ReadOnly Property DespatchDate(Optional ByVal arithOperator As String = "=") As Date
+        Public Property DespatchDate(Optional ByVal arithOperator As String = "=") As Date
             Get
                 Return GetFilterValue(Of Date)(TABLE_NAME, "DespatchDate", Date.MinValue)
             End Get
+            Set(value As DateTime)
+                SetFilter(TABLE_NAME, "DespatchDate", DbType.DateTime, value, arithOperator)
+            End Set
         End Property
 
     End Class

@@ -9,16 +9,6 @@ Partial Public Class vw_PalletReportServerMode
         Inherits Torvovia.Core.BaseFilterArguments
 
         ''' <summary>
-        ''' Write-only, unlike OrderDate and TruckLoadDate, so a despatch-date filter cannot be read
-        ''' back here. The operator defaults to "=" and goes to SetFilter with the value.
-        ''' </summary>
-        Public WriteOnly Property DespatchDate(Optional ByVal arithOperator As String = "=") As DateTime
-            Set(value As DateTime)
-                SetFilter(TABLE_NAME, "DespatchDate", DbType.DateTime, value, arithOperator)
-            End Set
-        End Property
-
-        ''' <summary>
         ''' Sets a from/to pair on DespatchDate through SetDateRange rather than one operator. The
         ''' arguments must stay in from-then-to order.
         ''' </summary>
@@ -526,13 +516,21 @@ Partial Public Class vw_PalletReportServerMode
         End Property
 
         ''' <summary>
-        ''' Read-only: nothing in this class sets "ReceiptPickTypeCode". The getter returns what is
+        ''' The getter returns what is
         ''' stored under that key, with "" passed as the default, and ignores arithOperator.
         ''' </summary>
-        Public ReadOnly Property ReceiptPickTypeCode(Optional ByVal arithOperator As String = "=") As String
+        Public Property ReceiptPickTypeCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(TABLE_NAME, "ReceiptPickTypeCode", "")
             End Get
+            Set(ByVal value As String)
+                ' Each filter here names the view by TABLE_NAME and the column by a FieldNames
+                ' constant. If a column is renamed in the view, its constant must change too,
+                ' or the filter will no longer match it. DbType.AnsiString sends the value as a
+                ' non-Unicode string parameter, so characters outside the database code page
+                ' are not kept.
+                Me.SetFilter(vw_PalletReportServerMode.TABLE_NAME, vw_PalletReportServerMode.FieldNames.ReceiptPickTypeCode, DbType.AnsiString, value, arithOperator)
+            End Set
         End Property
 
     End Class 'END class definition FilterArguments

@@ -20,24 +20,6 @@ Partial Public Class vw_PalletReportServerMode
         Inherits BaseFilterArguments
 
         ''' <summary>
-        ''' This Specifies filter on "ReceiptPickTypeCode" column in the "vw_PalletReportServerMode" table
-        ''' </summary>
-        ''' <param name="arithOperator">The Arithmetic operator to be used for the filter</param>
-        ''' <value>Value to filter on</value>
-        Public WriteOnly Property ReceiptPickTypeCode(Optional ByVal arithOperator As String = EQUALS_OPERATOR) As String
-            Set(ByVal value As String)
-                ' Each filter here names the view by TABLE_NAME and the column by a FieldNames
-                ' constant. If a column is renamed in the view, its constant must change too,
-                ' or the filter will no longer match it. This property is write-only, so a
-                ' pick type code filter can be set but not read back through it, unlike
-                ' ReceiptPickTypeDescription below. DbType.AnsiString sends the value as a
-                ' non-Unicode string parameter, so characters outside the database code page
-                ' are not kept.
-                Me.SetFilter(vw_PalletReportServerMode.TABLE_NAME, vw_PalletReportServerMode.FieldNames.ReceiptPickTypeCode, DbType.AnsiString, value, arithOperator)
-            End Set
-        End Property
-
-        ''' <summary>
         ''' This Specifies filter on "ReceiptPickTypeDescription" column in the "vw_PalletReportServerMode" table
         ''' </summary>
         ''' <param name="arithOperator">The Arithmetic operator to be used for the filter</param>

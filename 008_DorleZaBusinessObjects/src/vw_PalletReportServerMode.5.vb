@@ -893,10 +893,13 @@ Partial Public Class vw_PalletReportServerMode
       End Set
     End Property
 
-    Public ReadOnly Property ProductId(Optional ByVal arithOperator As String = "=") As Integer
+    Public Property ProductId(Optional ByVal arithOperator As String = "=") As Integer
       Get
         Return GetFilterValue(Of Integer)(vw_PalletReportServerMode.TABLE_NAME, "ProductId", 0)
       End Get
+      Set(value As Integer)
+          SetFilter(TABLE_NAME, "ProductId", DbType.Int32, value, arithOperator)
+      End Set
     End Property
 
   End Class

@@ -7,18 +7,6 @@ Partial Public Class vw_PalletReportServerMode
 
 #Region "Properties"
 
-        ''' <summary>
-        ''' Every filter is an indexed property keyed by an optional comparison operator, which
-        ''' defaults to "=". For example, args.VarietyId("&gt;=") = 5 passes 5 and "&gt;=" to
-        ''' SetFilter, and args.VarietyId = 5 passes 5 and "=". ProductId is write-only, so this
-        ''' class gives no way to read its filter back.
-        ''' </summary>
-        Public WriteOnly Property ProductId(Optional arithOperator As String = "=") As Integer
-            Set(value As Integer)
-                SetFilter(TABLE_NAME, "ProductId", DbType.Int32, value, arithOperator)
-            End Set
-        End Property
-
         Public WriteOnly Property ProductIds(Optional arithOperator As String = "=") As List(Of Integer)
             Set(value As List(Of Integer))
                 ' NameOf(ProductIds) becomes the literal "ProductIds" at compile time and is

@@ -443,14 +443,18 @@ Partial Public Class vw_PalletReportServerMode
     End Set
   End Property
   ''' <summary>
-  ''' This property has only a getter, which reads the value stored under the
-  ''' "PackProductGroupDescription" key. Passing an operator makes no difference to what is
-  ''' returned.
+  ''' The getter reads the value stored under the "PackProductGroupDescription" key. Passing
+  ''' an operator makes no difference to what is returned.
   ''' </summary>
-  Public ReadOnly Property PackProductGroupDescription(Optional ByVal arithOperator As String = "=") As String
+  Public Property PackProductGroupDescription(Optional ByVal arithOperator As String = "=") As String
     Get
       Return GetFilterValue(Of String)(TABLE_NAME, "PackProductGroupDescription", "")
     End Get
+    Set(value As String)
+    	' String filters are sent as DbType.AnsiString, a non-Unicode type, so characters
+    	' outside the database code page may not survive the comparison.
+    	SetFilter(vw_PalletReportServerMode.TABLE_NAME, "PackProductGroupDescription", DbType.AnsiString, value, arithOperator)
+    End Set
   End Property
 #End Region
 

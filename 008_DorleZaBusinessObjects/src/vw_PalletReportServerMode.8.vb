@@ -5,19 +5,6 @@ Partial Public Class vw_PalletReportServerMode
 	Partial Public Class FilterArguments
 		Inherits Torvovia.Core.BaseFilterArguments
 
-		''' <summary>
-		''' Every member keys its filter by vw_PalletReportServerMode.TABLE_NAME plus a column-name
-		''' string, and that string decides which column is filtered, not the property name. This
-		''' one has no getter, so a value set here cannot be read back through this class.
-		''' </summary>
-		Public WriteOnly Property PackProductGroupDescription(Optional arithOperator As String = "=") As String
-			Set(value As String)
-				' String filters are sent as DbType.AnsiString, a non-Unicode type, so characters
-				' outside the database code page may not survive the comparison.
-				SetFilter(vw_PalletReportServerMode.TABLE_NAME, "PackProductGroupDescription", DbType.AnsiString, value, arithOperator)
-			End Set
-		End Property
-
 		Public Property PackItemBrandId(Optional arithOperator As String = "=") As Integer
 			Get
 				' The getter does not pass arithOperator on, so the value read back is the same
@@ -523,13 +510,20 @@ Partial Public Class vw_PalletReportServerMode
 		End Property
 
 		''' <summary>
-		''' This property has no setter in this class. It only reads whatever filter value is stored
-		''' under the TippedPackrunId column.
+		''' Reads and sets the filter value stored under the TippedPackrunId column.
 		''' </summary>
-		Public ReadOnly Property TippedPackrunId(Optional arithOperator As String = "=") As Integer
+		Public Property TippedPackrunId(Optional arithOperator As String = "=") As Integer
 			Get
 				Return GetFilterValue(Of Integer)(vw_PalletReportServerMode.TABLE_NAME, "TippedPackrunId", 0)
 			End Get
+			Set(ByVal value As Integer)
+				' VB lets a property take a parameter, so the operator goes in parentheses. For
+				' example, f.TippedPackrunId = 12 passes "=" with 12, and f.TippedPackrunId(">=")
+				' = 12 passes ">=" with 12. The string "TippedPackrunId", not the property name,
+				' is what goes to SetFilter with TABLE_NAME, so renaming the property alone does
+				' not change the filter target.
+				SetFilter(TABLE_NAME, "TippedPackrunId", DbType.Int32, value, arithOperator)
+			End Set
 		End Property
 
 	End Class

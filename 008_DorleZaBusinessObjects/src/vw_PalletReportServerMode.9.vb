@@ -2,18 +2,6 @@ Partial Public Class vw_PalletReportServerMode
     Partial Public Class FilterArguments
         Inherits Torvovia.Core.BaseFilterArguments
 
-        ''' <summary>Filter Argument property for TippedPackrunId</summary>
-        Public WriteOnly Property TippedPackrunId(Optional ByVal arithOperator As String = "=") As Integer
-            Set(ByVal value As Integer)
-                ' VB lets a property take a parameter, so the operator goes in parentheses. For
-                ' example, f.TippedPackrunId = 12 passes "=" with 12, and f.TippedPackrunId(">=")
-                ' = 12 passes ">=" with 12. The string "TippedPackrunId", not the property name,
-                ' is what goes to SetFilter with TABLE_NAME, so renaming the property alone does
-                ' not change the filter target.
-                SetFilter(TABLE_NAME, "TippedPackrunId", DbType.Int32, value, arithOperator)
-            End Set
-        End Property
-
         ''' <summary>Filter Argument property for TippedPackrunIds</summary>
         Public WriteOnly Property TippedPackrunIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(value As List(Of Integer))
@@ -537,12 +525,17 @@ Partial Public Class vw_PalletReportServerMode
         End Property
 
         ''' <summary>Filter Argument property for SubVarietyGroupId</summary>
-        Public ReadOnly Property SubVarietyGroupId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property SubVarietyGroupId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                ' SubVarietyGroupId has no setter here, so nothing in this class writes the
-                ' "SubVarietyGroupId" key. The arithOperator parameter is accepted but never used.
+                ' The arithOperator parameter is not used by the getter.
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "SubVarietyGroupId", 0)
             End Get
+            Set(ByVal value As Integer)
+                ' arithOperator defaults to "=" and is passed through unchanged, so the caller
+                ' chooses the comparison. For example, SubVarietyGroupId(">=") = 5 asks for ids of
+                ' 5 and above.
+                SetFilter(TABLE_NAME, "SubVarietyGroupId", DbType.Int32, value, arithOperator)
+            End Set
         End Property
 
     End Class

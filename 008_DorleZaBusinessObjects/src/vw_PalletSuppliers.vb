@@ -122,7 +122,7 @@ Public Class vw_PalletSuppliers
 		''' The Default property, so args("=") = 12 sets a PalletId filter.
 		''' </summary>
 		<DisplayName("False"), RadPropertyKey(TABLE_NAME, "PalletId")> _
-		Public Default Property PalletId(Optional ByVal arithOperator As String = "=") As Int32
+		Public Property PalletId(Optional ByVal arithOperator As String = "=") As Int32
 			Get
 				Return GetFilterValue(Of Int32)(TABLE_NAME, "PalletId", 0)
 			End Get

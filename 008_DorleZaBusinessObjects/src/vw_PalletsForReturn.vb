@@ -149,7 +149,7 @@ Public Class vw_PalletsForReturn
 		''' args("&gt;") = 5 sets a PackrunId filter with the "&gt;" operator.
 		''' </summary>
 		<DisplayName("False"), RadPropertyKey(TABLE_NAME, "PackrunId")> _
-		Public Default Property PackrunId(Optional ByVal arithOperator As String = "=") As Int32
+		Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Int32
 			Get
 				Return GetFilterValue(Of Int32)(TABLE_NAME, "PackrunId", 0)
 			End Get

@@ -204,7 +204,7 @@ Public Class vw_PaymentAccountCostCalculation
 		''' Only this property carries the key attribute, which pairs the view name with the
 		''' PaymentAccountId field.
 		''' </summary>
-		<Torvovia.Interfaces.RadPropertyKeyAttribute(TABLE_NAME, FieldNames.PaymentAccountId)>
+		<Torvovia.Interfaces.RadPropertyKey(TABLE_NAME, FieldNames.PaymentAccountId)>
 		<DisplayName("False")>
 		Public Property PaymentAccountId(Optional arithOperator As String = "=") As Integer
 			Get

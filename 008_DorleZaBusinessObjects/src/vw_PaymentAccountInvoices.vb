@@ -85,7 +85,7 @@ Public Class vw_PaymentAccountInvoices
         ''' </summary>
         <DisplayName("False")>
         <RadPropertyKey(vw_PaymentAccountInvoices.TABLE_NAME, vw_PaymentAccountInvoices.FieldNames.PaymentAccountId)>
-        Default Property PaymentAccountId(Optional ByVal arithOperator As String = "=") As Integer
+        Property PaymentAccountId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(vw_PaymentAccountInvoices.TABLE_NAME, vw_PaymentAccountInvoices.FieldNames.PaymentAccountId, 0)
             End Get

@@ -316,7 +316,7 @@ Public Class vw_PaymentAccountSummary
         ''' Filters the SupplierId field. The default arithOperator is "="
         ''' </summary>
         <DisplayName("False"), RadPropertyKey("vw_PaymentAccountSummary", "SupplierId")> _
-        Default Public Property SupplierId(Optional arithOperator As String = "=") As Integer
+        Public Property SupplierId(Optional arithOperator As String = "=") As Integer
             Get
                 ' SupplierId is the Default property of FilterArguments, so an assignment such as
                 ' args("=") = 5, with no member name, sets a SupplierId filter. As in every getter

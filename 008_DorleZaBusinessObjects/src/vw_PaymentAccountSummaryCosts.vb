@@ -136,7 +136,7 @@ Public Class vw_PaymentAccountSummaryCosts
 		''' </summary>
 		<DisplayName("False")> _
 		<RadPropertyKey(vw_PaymentAccountSummaryCosts.TABLE_NAME, vw_PaymentAccountSummaryCosts.FieldNames.PlantingId)> _
-		Default Public Property PlantingId(Optional ByVal arithOperator As String = "=") As Int32
+		Public Property PlantingId(Optional ByVal arithOperator As String = "=") As Int32
 			Get
 				' Getter and setter use the same table and field key, so both must name the same
 				' FieldNames constant.

@@ -301,7 +301,7 @@ dbo.vw_PaymentPricingSales.HarvestDate
 		''' <summary> GrossSales Property </summary>
 		<Torvovia.Interfaces.RadPropertyKey(vw_PaymentPricingSales.TABLE_NAME, FieldNames.GrossSales)>
 		<ComponentModel.DisplayName("False")>
-           Public Default Property GrossSales(Optional arithOperator As String = "=") As Decimal
+           Public Property GrossSales(Optional arithOperator As String = "=") As Decimal
                Get
                    ' GrossSales is the class's Default property, so indexing the filter object
                    ' with an operator sets or reads GrossSales. For example, filter(">") = 100D

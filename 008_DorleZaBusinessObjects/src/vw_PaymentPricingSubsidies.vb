@@ -117,7 +117,7 @@ Public Class vw_PaymentPricingSubsidies
         ''' shorthand filters on.
         ''' </summary>
         <DisplayName("False"), RadPropertyKey(TABLE_NAME, "PaymentAccountId")>
-        Default Public Property PaymentAccountId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property PaymentAccountId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return Me.GetFilterValue(Of Integer)(TABLE_NAME, "PaymentAccountId", 0)
             End Get

@@ -202,7 +202,7 @@ Public Class vw_PrintingStationConfigurationCustom
         ''' </summary>
         <System.ComponentModel.DisplayName("False")> _
         <RadPropertyKey(TABLE_NAME, "PackrunId")> _
-        Default Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return MyBase.GetFilterValue(Of Integer)(TABLE_NAME, "PackrunId")
             End Get

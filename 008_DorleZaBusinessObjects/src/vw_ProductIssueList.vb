@@ -340,7 +340,7 @@ Public Class vw_ProductIssueList
         ''' filter.
         ''' </summary>
         <RadPropertyKey(TABLE_NAME, FieldNames.ProductIssueId), System.ComponentModel.DisplayName("False")> _
-            Default Property ProductIssueId(Optional ByVal arithOperator As String = "=") As Integer
+            Property ProductIssueId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.ProductIssueId, 0)
             End Get

@@ -91,7 +91,7 @@ Public Class vw_ProductIssuePallets
         ''' </summary>
         <RadPropertyKey("vw_ProductIssuePallets", "ProductIssueId")>
         <DisplayName("False")>
-        Default Public Property ProductIssueId(Optional arithOperator As String = "=") As Integer
+        Public Property ProductIssueId(Optional arithOperator As String = "=") As Integer
             Get
                 ' The default passed is Nothing, which VB converts to 0 for an Integer property.
                 Return GetFilterValue(Of Integer)(vw_ProductIssuePallets.TABLE_NAME, FieldNames.ProductIssueId, Nothing)

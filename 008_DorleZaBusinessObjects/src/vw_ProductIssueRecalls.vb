@@ -82,7 +82,7 @@ Public Class vw_ProductIssueRecalls
         ''' </summary>
         <RadPropertyKey("vw_ProductIssueRecalls", "ProductIssueId")>
         <DisplayName("False")>
-        Default Public Property ProductIssueId(Optional arithOperator As String = "=") As Integer
+        Public Property ProductIssueId(Optional arithOperator As String = "=") As Integer
             Get
                 ' GetFilterValue gets Nothing as its default, which is 0 for Integer.
                 Return GetFilterValue(Of Integer)(vw_ProductIssueRecalls.TABLE_NAME, FieldNames.ProductIssueId, Nothing)

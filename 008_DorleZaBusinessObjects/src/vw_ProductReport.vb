@@ -180,7 +180,7 @@ Partial Public Class vw_ProductReport
 		''' </summary>
 		<System.ComponentModel.DisplayName("False")> _
 		<RadPropertyKey("vw_ProductReport", "ProductId")> _
-        Default Public Property ProductId(Optional ByVal arithOperator As String = "=") As Int32
+        Public Property ProductId(Optional ByVal arithOperator As String = "=") As Int32
             Get
 				Return GetFilterValue(Of Int32)(vw_ProductReport.TABLE_NAME, "ProductId", 0)
             End Get

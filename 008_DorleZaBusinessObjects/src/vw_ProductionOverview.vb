@@ -187,7 +187,7 @@ Public Class vw_ProductionOverview
 
         <System.ComponentModel.DisplayName("False")>
         <RadPropertyKey(TABLE_NAME, FieldNames.PackrunCode)>
-        Default Public Property PackrunCode(Optional ByVal arithOperator As String = "=") As String
+        Public Property PackrunCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.PackrunCode, "")
             End Get

@@ -176,7 +176,7 @@ Public Class vw_ProductionPlanAllocatedAndRequested
         ''' </summary>
         <System.ComponentModel.DisplayName("False")> _
         <RadPropertyKey("vw_ProductionPlanAllocatedAndRequested", "ProductionPlanRequestLineId")> _
-        Default Public Property ProductionPlanRequestLineId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property ProductionPlanRequestLineId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' Each getter passes a fallback typed to match its property: 0 for Integer, ""
                 ' for String and Nothing for Date.

@@ -110,7 +110,7 @@ Public Class vw_ProductionPlanGraderCodes
 
     <RadPropertyKey(vw_ProductionPlanGraderCodes.TABLE_NAME, FieldNames.ProductionPlanId), _
     DisplayName("False")>
-    Default Public Property ProductionPlanId(Optional ByVal arithOperator As String = "=") As Integer
+    Public Property ProductionPlanId(Optional ByVal arithOperator As String = "=") As Integer
       Get
         ' Returns 0 when no ProductionPlanId filter has been set.
         Return GetFilterValue(Of Integer)(vw_ProductionPlanGraderCodes.TABLE_NAME, FieldNames.ProductionPlanId, 0)

@@ -119,7 +119,7 @@ Public Class vw_ProductionPlanPackToStock
       ''' </summary>
       <DisplayName("False")>
       <RadPropertyKey(TABLE_NAME, FieldNames.ProductId)>
-      Default Public Property ProductId(Optional ByVal arithOperator As String = "=") As Integer
+      Public Property ProductId(Optional ByVal arithOperator As String = "=") As Integer
          Get
             Return GetFilterValue(TABLE_NAME, FieldNames.ProductId, 0)
          End Get

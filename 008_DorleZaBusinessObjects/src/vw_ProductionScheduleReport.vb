@@ -154,7 +154,7 @@ Public Class vw_ProductionScheduleReport
         ''' </summary>
         <DisplayName("False")>
         <RadPropertyKey(TABLE_NAME, FieldNames.FacilityId)>
-        Default Public Property FacilityId(Optional ByVal arithOperator As String = "=") As Int32
+        Public Property FacilityId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 ' An unset filter reads back as 0, so a filter deliberately set to 0 cannot be
                 ' told apart from no filter through this getter. String filters behave the same

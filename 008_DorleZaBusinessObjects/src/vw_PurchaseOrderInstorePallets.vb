@@ -150,7 +150,7 @@ Public Class vw_PurchaseOrderInstorePallets
 
     <System.ComponentModel.DisplayName("False")>
     <Torvovia.Interfaces.RadPropertyKey("vw_PurchaseOrderInstorePallets", "PurchaseOrderId")>
-    Default Public Property PurchaseOrderId(Optional ByVal arithOperator As String = "=") As Integer
+    Public Property PurchaseOrderId(Optional ByVal arithOperator As String = "=") As Integer
       Get
         Return Me.GetFilterValue(Of Integer)(vw_PurchaseOrderInstorePallets.TABLE_NAME, vw_PurchaseOrderInstorePallets.FieldNames.PurchaseOrderId, 0)
       End Get

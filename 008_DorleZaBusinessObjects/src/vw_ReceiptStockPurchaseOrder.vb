@@ -98,7 +98,7 @@ Public Class vw_ReceiptStockPurchaseOrder
         ''' </summary>
         <System.ComponentModel.DisplayName("False")>
         <RadPropertyKey("vw_ReceiptStockPurchaseOrder", "PackId")>
-        Public Default Property PackId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property PackId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' The getter ignores arithOperator, so PackId(">") reads the same value as
                 ' PackId().

@@ -130,7 +130,7 @@ Public Class vw_ReturnInwardsPalletSummary
         ''' </summary>
         <System.ComponentModel.DisplayName("False")>
         <RadPropertyKey("vw_ReturnInwardsPalletSummary", "InwardsReceiptId")>
-        Public Default Property InwardsReceiptId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property InwardsReceiptId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' The getter ignores arithOperator, so InwardsReceiptId(">") reads the same as
                 ' InwardsReceiptId().

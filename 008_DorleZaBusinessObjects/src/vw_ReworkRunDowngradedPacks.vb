@@ -136,7 +136,7 @@ Public Class vw_ReworkRunDowngradedPacks
 
 		<System.ComponentModel.DisplayName("False")> _
 		<RadPropertyKey(vw_ReworkRunDowngradedPacks.TABLE_NAME, vw_ReworkRunDowngradedPacks.FieldNames.ReworkRunId)> _
-		Default Public Overloads Property ReworkRunId(Optional ByVal arithOperator As String = "=") As Int32
+		Public Overloads Property ReworkRunId(Optional ByVal arithOperator As String = "=") As Int32
 			Get
 				' Zero is passed as the value to use when no ReworkRunId filter is held.
 				Return Me.GetFilterValue(Of Int32)(vw_ReworkRunDowngradedPacks.TABLE_NAME, vw_ReworkRunDowngradedPacks.FieldNames.ReworkRunId, 0)

@@ -108,7 +108,7 @@ Public Class vw_ReworkRunReport
         ''' Because the property is Default, VB requires a parameter, and the optional
         ''' arithOperator meets that. This is the only getter that passes 0 as a third argument.
         ''' </summary>
-        <RadPropertyKey("vw_ReworkRunReport", "PackrunId"), DisplayName("False")> Default Public Shadows Property PackrunId(Optional ByVal arithOperator As String = "=") As Integer
+        <RadPropertyKey("vw_ReworkRunReport", "PackrunId"), DisplayName("False")> Public Shadows Property PackrunId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return Me.GetFilterValue(Of Integer)(vw_ReworkRunReport.TABLE_NAME, "PackrunId", 0)
             End Get

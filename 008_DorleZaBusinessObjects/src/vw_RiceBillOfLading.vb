@@ -164,7 +164,7 @@ Public Class vw_RiceBillOfLading
         ''' </summary>
         <System.ComponentModel.DisplayName("False")>
         <RadPropertyKey("vw_RiceBillOfLading", "DespatchID")>
-        Default Public Property DespatchId(Optional ByVal arithOperator As String = "=") As Int32
+        Public Property DespatchId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 ' The third argument is the fallback value, so a getter on an unset filter returns
                 ' 0, "" or Nothing instead of failing.

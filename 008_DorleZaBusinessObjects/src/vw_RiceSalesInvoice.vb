@@ -246,7 +246,7 @@ Imports System.Runtime.Serialization
         ''' </summary>
         <DisplayName("False")>
         <RadPropertyKey("vw_RiceSalesInvoice", "DespatchID")>
-        Default Public Property DespatchId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property DespatchId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(vw_RiceSalesInvoice.TABLE_NAME, vw_RiceSalesInvoice.FieldNames.DespatchId, 0)
             End Get

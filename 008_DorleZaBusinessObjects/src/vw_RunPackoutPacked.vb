@@ -71,7 +71,7 @@ Public Class vw_RunPackoutPacked
         ''' args("&gt;=") = 10, reads or sets the PackrunId filter.
         ''' </summary>
         <DisplayName("False"), RadPropertyKey(TABLE_NAME, "PackrunId")> _
-        Default Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' This getter falls back to 0 when no PackrunId filter is set, while the other
                 ' getters pass no fallback value.

@@ -45,7 +45,7 @@ Imports System.ComponentModel
         ''' <remarks></remarks>
         <DisplayName("False")>
         <RadPropertyKey(TABLE_NAME, FieldNames.PackrunId)>
-        Default Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' PackrunId is the Default property, so indexer syntax on the filter object sets
                 ' it: filterArgs(">=") = 100 adds a PackrunId filter with operator ">=" and value

@@ -201,7 +201,7 @@ Public Class vw_RunPackoutReportTreeRun
 
             <System.ComponentModel.DisplayName("False")>
             <RadPropertyKey("vw_RunPackoutReportTreeRun", "PackrunId")>
-            Default Public Property PackrunId(Optional arithOperator As String = "=") As Integer
+            Public Property PackrunId(Optional arithOperator As String = "=") As Integer
                 Get
                     ' The column key here must stay identical to the one in the setter below, or
                     ' the getter reads a different entry than was written.

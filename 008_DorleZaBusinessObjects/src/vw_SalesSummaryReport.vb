@@ -227,7 +227,7 @@ Public Class vw_SalesSummaryReport
         ''' The operator argument defaults to "=".
         ''' </summary>
         <RadPropertyKey(TABLE_NAME, FieldNames.DespatchRef), DisplayName("False")>
-        Default Public Property DespatchRef(Optional ByVal arithOperator As String = "=") As String
+        Public Property DespatchRef(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.DespatchRef, "")
             End Get

@@ -261,7 +261,7 @@ Imports System.ComponentModel.DataAnnotations
         ''' <param name="arithOperator"> Optional Qualifi</param>
         <RadPropertyKey("vw_SalesSummaryReportComplete", "DespatchRef")>
         <DisplayName("False")>
-        Default Public Property DespatchRef(Optional ByVal arithOperator As String = "=") As String
+        Public Property DespatchRef(Optional ByVal arithOperator As String = "=") As String
             Get
                 ' The getter does not pass arithOperator and reads by column key alone.
                 ' Reading a filter back therefore does not show which operator it was set

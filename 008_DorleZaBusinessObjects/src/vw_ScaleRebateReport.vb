@@ -77,7 +77,7 @@ Public Class vw_ScaleRebateReport
     Public Class FilterArguments
         Inherits BaseFilterArguments
 
-        <Torvovia.Interfaces.RadPropertyKeyAttribute(TABLE_NAME, "PackrunId")> _
+        <Torvovia.Interfaces.RadPropertyKey(TABLE_NAME, "PackrunId")> _
             <System.ComponentModel.DisplayName("False")> _
         Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Integer
             Get

@@ -94,7 +94,7 @@ Public Class vw_ServiceInvoiceTemplateLineProducts
         ''' </summary>
         <System.ComponentModel.DisplayName("False")> _
         <Torvovia.Interfaces.RadPropertyKey("vw_ServiceInvoiceTemplateLineProducts", "ServiceInvoiceTemplateLineId")> _
-        Public Default Property ServiceInvoiceTemplateLineId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property ServiceInvoiceTemplateLineId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(vw_ServiceInvoiceTemplateLineProducts.TABLE_NAME, vw_ServiceInvoiceTemplateLineProducts.FieldNames.ServiceInvoiceTemplateLineId, 0)
             End Get

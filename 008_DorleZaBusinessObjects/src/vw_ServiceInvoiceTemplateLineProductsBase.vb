@@ -100,7 +100,7 @@ Public Class vw_ServiceInvoiceTemplateLineProductsBase
         ''' </summary>
         <System.ComponentModel.DisplayName("False")> _
         <Torvovia.Interfaces.RadPropertyKey("vw_ServiceInvoiceTemplateLineProductsBase", "ServiceInvoiceTemplateLineId")> _
-        Public Default Property ServiceInvoiceTemplateLineId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property ServiceInvoiceTemplateLineId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(vw_ServiceInvoiceTemplateLineProductsBase.TABLE_NAME, vw_ServiceInvoiceTemplateLineProductsBase.FieldNames.ServiceInvoiceTemplateLineId, 0)
             End Get

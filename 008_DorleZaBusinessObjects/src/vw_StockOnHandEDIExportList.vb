@@ -550,7 +550,7 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of Integer)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.FacilityId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.FacilityId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.FacilityId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
 
@@ -560,7 +560,7 @@ Public Class vw_StockOnHandEDIExportList
         ''' </summary>
         WriteOnly Property [FacilityIds](Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.FacilityId, Data.DbType.Int32, value, arithOperator, "FacilityIds", "FacilityIds")
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.FacilityId, Global.System.Data.DbType.Int32, value, arithOperator, "FacilityIds", "FacilityIds")
             End Set
         End Property
 
@@ -569,7 +569,7 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of String)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.FacilityCode, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.FacilityCode, Data.DbType.String, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.FacilityCode, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
 
@@ -578,7 +578,7 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of String)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PackrunCode, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PackrunCode, Data.DbType.String, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PackrunCode, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
 
@@ -587,13 +587,13 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of Integer)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.SupplierId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.SupplierId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.SupplierId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
 
         WriteOnly Property [SupplierIds](Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.SupplierId, Data.DbType.Int32, value, arithOperator, "SupplierIds", "SupplierIds")
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.SupplierId, Global.System.Data.DbType.Int32, value, arithOperator, "SupplierIds", "SupplierIds")
             End Set
         End Property
 
@@ -602,7 +602,7 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of String)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.SupplierCode, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.SupplierCode, Data.DbType.String, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.SupplierCode, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
 
@@ -611,13 +611,13 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of Integer)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.SupplierModuleId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.SupplierModuleId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.SupplierModuleId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
 
         WriteOnly Property [SupplierModuleIds](Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.SupplierModuleId, Data.DbType.Int32, value, arithOperator, "SupplierModuleIds", "SupplierModuleIds")
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.SupplierModuleId, Global.System.Data.DbType.Int32, value, arithOperator, "SupplierModuleIds", "SupplierModuleIds")
             End Set
         End Property
 
@@ -626,7 +626,7 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of String)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.SupplierModuleCode, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.SupplierModuleCode, Data.DbType.String, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.SupplierModuleCode, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
 
@@ -635,7 +635,7 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of String)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PlantingCode, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PlantingCode, Data.DbType.String, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PlantingCode, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
 
@@ -644,13 +644,13 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of Integer)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.VarietyId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.VarietyId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.VarietyId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
 
         WriteOnly Property [VarietyIds](Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.VarietyId, Data.DbType.Int32, value, arithOperator, "VarietyIds", "VarietyIds")
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.VarietyId, Global.System.Data.DbType.Int32, value, arithOperator, "VarietyIds", "VarietyIds")
             End Set
         End Property
 
@@ -659,7 +659,7 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of String)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.VarietyCode, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.VarietyCode, Data.DbType.String, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.VarietyCode, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
 
@@ -668,13 +668,13 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of Integer)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.GradeId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.GradeId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.GradeId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
 
         WriteOnly Property [GradeIds](Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.GradeId, Data.DbType.Int32, value, arithOperator, "GradeIds", "GradeIds")
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.GradeId, Global.System.Data.DbType.Int32, value, arithOperator, "GradeIds", "GradeIds")
             End Set
         End Property
 
@@ -683,7 +683,7 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of String)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.GradeCode, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.GradeCode, Data.DbType.String, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.GradeCode, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
 
@@ -692,13 +692,13 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of Integer)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProductSizeId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProductSizeId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProductSizeId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
 
         WriteOnly Property [ProductSizeIds](Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProductSizeId, Data.DbType.Int32, value, arithOperator, "ProductSizeIds", "ProductSizeIds")
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProductSizeId, Global.System.Data.DbType.Int32, value, arithOperator, "ProductSizeIds", "ProductSizeIds")
             End Set
         End Property
 
@@ -707,7 +707,7 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of String)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProductSizeCode, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProductSizeCode, Data.DbType.String, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProductSizeCode, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
 
@@ -716,13 +716,13 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of Integer)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.BrandId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.BrandId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.BrandId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
 
         WriteOnly Property [BrandIds](Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.BrandId, Data.DbType.Int32, value, arithOperator, "BrandIds", "BrandIds")
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.BrandId, Global.System.Data.DbType.Int32, value, arithOperator, "BrandIds", "BrandIds")
             End Set
         End Property
 
@@ -731,7 +731,7 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of String)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.BrandCode, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.BrandCode, Data.DbType.String, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.BrandCode, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
 
@@ -740,13 +740,13 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of Integer)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PackTypeId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PackTypeId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PackTypeId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
 
         WriteOnly Property [PackTypeIds](Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PackTypeId, Data.DbType.Int32, value, arithOperator, "PackTypeIds", "PackTypeIds")
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PackTypeId, Global.System.Data.DbType.Int32, value, arithOperator, "PackTypeIds", "PackTypeIds")
             End Set
         End Property
 
@@ -755,7 +755,7 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of String)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PackTypeCode, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PackTypeCode, Data.DbType.String, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PackTypeCode, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
 
@@ -764,13 +764,13 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of Integer)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.HandlingUnitId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.HandlingUnitId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.HandlingUnitId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
 
         WriteOnly Property [HandlingUnitIds](Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.HandlingUnitId, Data.DbType.Int32, value, arithOperator, "HandlingUnitIds", "HandlingUnitIds")
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.HandlingUnitId, Global.System.Data.DbType.Int32, value, arithOperator, "HandlingUnitIds", "HandlingUnitIds")
             End Set
         End Property
 
@@ -779,7 +779,7 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of String)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.HandlingUnitCode, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.HandlingUnitCode, Data.DbType.String, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.HandlingUnitCode, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
 
@@ -788,13 +788,13 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of Integer)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PackrunId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PackrunId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PackrunId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
 
         WriteOnly Property [PackrunIds](Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PackrunId, Data.DbType.Int32, value, arithOperator, "PackrunIds", "PackrunIds")
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PackrunId, Global.System.Data.DbType.Int32, value, arithOperator, "PackrunIds", "PackrunIds")
             End Set
         End Property
 
@@ -805,7 +805,7 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of Date)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PackedOnDate, #12:00:00 AM#)
             End Get
             Set(ByVal value As Date)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PackedOnDate, Data.DbType.DateTime, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PackedOnDate, Global.System.Data.DbType.DateTime, value, arithOperator)
             End Set
         End Property
 
@@ -821,13 +821,13 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of Integer)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.BatchId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.BatchId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.BatchId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
 
         WriteOnly Property [BatchIds](Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.BatchId, Data.DbType.Int32, value, arithOperator, "BatchIds", "BatchIds")
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.BatchId, Global.System.Data.DbType.Int32, value, arithOperator, "BatchIds", "BatchIds")
             End Set
         End Property
 
@@ -836,7 +836,7 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of String)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.BatchCode, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.BatchCode, Data.DbType.String, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.BatchCode, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
 
@@ -845,13 +845,13 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of Integer)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProduceId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProduceId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProduceId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
 
         WriteOnly Property [ProduceIds](Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProduceId, Data.DbType.Int32, value, arithOperator, "ProduceIds", "ProduceIds")
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProduceId, Global.System.Data.DbType.Int32, value, arithOperator, "ProduceIds", "ProduceIds")
             End Set
         End Property
 
@@ -860,7 +860,7 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of String)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProduceCode, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProduceCode, Data.DbType.String, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProduceCode, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
 
@@ -869,13 +869,13 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of Integer)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProductId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProductId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProductId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
 
         WriteOnly Property [ProductIds](Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProductId, Data.DbType.Int32, value, arithOperator, "ProductIds", "ProductIds")
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProductId, Global.System.Data.DbType.Int32, value, arithOperator, "ProductIds", "ProductIds")
             End Set
         End Property
 
@@ -884,7 +884,7 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of String)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProductCode, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProductCode, Data.DbType.String, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProductCode, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
 
@@ -893,7 +893,7 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of String)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProductDescription, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProductDescription, Data.DbType.String, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ProductDescription, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
 
@@ -902,7 +902,7 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of Integer)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.Packs, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.Packs, Data.DbType.Int32, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.Packs, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
 
@@ -911,7 +911,7 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of Date)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.HarvestDate, #12:00:00 AM#)
             End Get
             Set(ByVal value As Date)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.HarvestDate, Data.DbType.DateTime, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.HarvestDate, Global.System.Data.DbType.DateTime, value, arithOperator)
             End Set
         End Property
 
@@ -927,7 +927,7 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of String)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PalletNumber, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PalletNumber, Data.DbType.String, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PalletNumber, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
 
@@ -936,7 +936,7 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of String)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.SupplierDescription, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.SupplierDescription, Data.DbType.String, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.SupplierDescription, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
 
@@ -945,7 +945,7 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of Boolean)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.InwardsProduct, False)
             End Get
             Set(ByVal value As Boolean)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.InwardsProduct, Data.DbType.Boolean, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.InwardsProduct, Global.System.Data.DbType.Boolean, value, arithOperator)
             End Set
         End Property
 
@@ -954,13 +954,13 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of Integer)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PlantingId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PlantingId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PlantingId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
 
         WriteOnly Property [PlantingIds](Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PlantingId, Data.DbType.Int32, value, arithOperator, "PlantingIds", "PlantingIds")
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PlantingId, Global.System.Data.DbType.Int32, value, arithOperator, "PlantingIds", "PlantingIds")
             End Set
         End Property
 
@@ -969,7 +969,7 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of String)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ExternalProductCode, "")
             End Get
             Set(ByVal value As String)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ExternalProductCode, Data.DbType.String, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.ExternalProductCode, Global.System.Data.DbType.String, value, arithOperator)
             End Set
         End Property
 
@@ -978,7 +978,7 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of Boolean)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.IsBinPalletType, False)
             End Get
             Set(ByVal value As Boolean)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.IsBinPalletType, Data.DbType.Boolean, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.IsBinPalletType, Global.System.Data.DbType.Boolean, value, arithOperator)
             End Set
         End Property
 
@@ -987,7 +987,7 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of Decimal)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.Weight, 0)
             End Get
             Set(ByVal value As Decimal)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.Weight, Data.DbType.Decimal, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.Weight, Global.System.Data.DbType.Decimal, value, arithOperator)
             End Set
         End Property
 
@@ -996,7 +996,7 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of Integer)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.FruitPerPack, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.FruitPerPack, Data.DbType.Int32, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.FruitPerPack, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
 
@@ -1005,13 +1005,13 @@ Public Class vw_StockOnHandEDIExportList
                 Return GetFilterValue(Of Integer)(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PalletStatusId, 0)
             End Get
             Set(ByVal value As Integer)
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PalletStatusId, Data.DbType.Int32, value, arithOperator)
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PalletStatusId, Global.System.Data.DbType.Int32, value, arithOperator)
             End Set
         End Property
 
         WriteOnly Property [PalletStatusIds](Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PalletStatusId, Data.DbType.Int32, value, arithOperator, "PalletStatusIds", "PalletStatusIds")
+                SetFilter(vw_StockOnHandEDIExportList.TABLE_NAME, vw_StockOnHandEDIExportList.FieldNames.PalletStatusId, Global.System.Data.DbType.Int32, value, arithOperator, "PalletStatusIds", "PalletStatusIds")
             End Set
         End Property
 

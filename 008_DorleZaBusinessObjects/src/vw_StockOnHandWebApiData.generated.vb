@@ -118,7 +118,7 @@ Public Class vw_StockOnHandWebApiData
         ''' example, args("&gt;") = 100 sets a palletid filter with operator "&gt;".
         ''' </summary>
         <System.ComponentModel.DisplayName("False"), RadPropertyKey("vw_StockOnHandWebApiData", "palletid")> _
-        Default Public Property Palletid(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property Palletid(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return Me.GetFilterValue(Of Integer)(vw_StockOnHandWebApiData.TABLE_NAME, "palletid", 0)
             End Get

@@ -460,7 +460,7 @@ Public Class vw_SubPackReport
         ''' </summary>
         <RadPropertyKey(TABLE_NAME, "PalletId")> _
         <System.ComponentModel.DisplayName("False")> _
-        Default Public Property PalletId(Optional ByVal arithOperator As String = "=") As Int32
+        Public Property PalletId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 Return MyBase.GetFilterValue(TABLE_NAME, "PalletId", 0)
             End Get

@@ -103,7 +103,7 @@ Public Class vw_TippedSummaryReceiptPackruns
 
         <System.ComponentModel.DisplayName("False")>
         <RadPropertyKey("vw_TippedSummaryReceiptPackruns", "PackrunId")>
-        Default Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(TABLE_NAME, "PackrunId", Nothing)
             End Get

@@ -96,7 +96,7 @@ Public Class FilterArguments
     ''' </summary>
     <System.ComponentModel.DisplayName("False")>
     <RadPropertyKey("vw_TransPalletTippedUsage", "TransHeaderId")>
-    Default Public Property TransHeaderId(Optional ByVal arithOperator As String = "=") As System.Int32
+    Public Property TransHeaderId(Optional ByVal arithOperator As String = "=") As System.Int32
         Get
             ' Each filter is stored under TABLE_NAME and the view's column name, so these
             ' strings must match the view exactly.

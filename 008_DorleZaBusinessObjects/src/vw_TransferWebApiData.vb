@@ -214,7 +214,7 @@ Public Class vw_TransferWebApiData
         ''' Only PalletNumber carries these two attributes. The other filter properties have no
         ''' attributes.
         ''' </summary>
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.PalletNumber)>
+        <RadPropertyKey(TABLE_NAME, FieldNames.PalletNumber)>
         <DisplayName("False")>
         Public Property PalletNumber(Optional ByVal arithOperator As String = "=") As String
             Get

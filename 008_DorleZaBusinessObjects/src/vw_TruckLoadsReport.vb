@@ -254,7 +254,7 @@ Class FieldNames
     ''' </summary>
     <System.ComponentModel.DisplayName("False")>
     <RadPropertyKey(TABLE_NAME, FieldNames.PalletNumber)>
-    Default Public Property PalletNumber(Optional ByVal arithOperator As String = "=") As String
+    Public Property PalletNumber(Optional ByVal arithOperator As String = "=") As String
         Get
             Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.PalletNumber, String.Empty)
         End Get

@@ -224,7 +224,7 @@ Public Class vw_TrueCommerceEDIExport
     ''' </summary>
     <ComponentModel.DisplayName("False")>
     <RadPropertyKey("vw_TrueCommerceEDIExport", "OrderID")>
-    Public Default Property OrderId(Optional ByVal arithOperator As String = "=") As Int32
+    Public Property OrderId(Optional ByVal arithOperator As String = "=") As Int32
       Get
         Return GetFilterValue(TABLE_NAME, vw_TrueCommerceEDIExport.FieldNames.OrderId, 0)
       End Get

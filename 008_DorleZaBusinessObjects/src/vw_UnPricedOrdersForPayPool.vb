@@ -92,7 +92,7 @@ Public Class vw_UnPricedOrdersForPayPool
         ''' Units Instore
         ''' </summary>
     <DisplayName("False")>
-    <RadPropertyKeyAttribute(vw_UnPricedOrdersForPayPool.TABLE_NAME, vw_UnPricedOrdersForPayPool.FieldNames.UnitsInstore)>
+    <RadPropertyKey(vw_UnPricedOrdersForPayPool.TABLE_NAME, vw_UnPricedOrdersForPayPool.FieldNames.UnitsInstore)>
     Public Property UnitsInstore(Optional ByVal arithOperator As String = "=") As Integer
         Get
             ' An unset filter reads back as 0, so a getter cannot tell an unset filter from a

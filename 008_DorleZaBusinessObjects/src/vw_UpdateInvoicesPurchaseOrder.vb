@@ -37,7 +37,7 @@ Public Class vw_UpdateInvoicesPurchaseOrder
    ''' condition. For example, args("&gt;") = 50 filters to Id &gt; 50.
    ''' </summary>
    <DisplayName("False"), RadPropertyKey("vw_UpdateInvoicesPurchaseOrder", "Id")>
-   Default Public Property Id(Optional arithOperator As String = "=") As Integer
+   Public Property Id(Optional arithOperator As String = "=") As Integer
      Get
        ' The third argument is the fallback handed to GetFilterValue, so a stored condition of Id
        ' = 0 reads back the same as that fallback.

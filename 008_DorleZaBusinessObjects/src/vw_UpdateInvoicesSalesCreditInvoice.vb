@@ -39,7 +39,7 @@ Public Class vw_UpdateInvoicesSalesCreditInvoice
    ''' condition. For example, args("&lt;") = 100 filters to Id &lt; 100.
    ''' </summary>
    <DisplayName("False"), RadPropertyKey("vw_UpdateInvoicesSalesCreditInvoice", "Id")>
-   Default Public Property Id(Optional arithOperator As String = "=") As Integer
+   Public Property Id(Optional arithOperator As String = "=") As Integer
      Get
        ' The third argument is the fallback handed to GetFilterValue, so a stored condition of Id
        ' = 0 reads back the same as that fallback.

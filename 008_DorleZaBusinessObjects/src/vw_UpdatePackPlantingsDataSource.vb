@@ -185,16 +185,16 @@ Public Class vw_UpdatePackPlantingsDataSource
         ''' List properties are write-only and carry the same column key as their single-value
         ''' partner. PalletIds and PalletId both filter the PalletId column.
         ''' </summary>
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.PalletId)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.PalletId)> _
         Public WriteOnly Property PalletIds(Optional ByVal arithOperator As String = "=") As List(Of Int32)
             Set(ByVal Value As List(Of Int32))
                 SetFilter(TABLE_NAME, FieldNames.PalletId, DbType.Int32, Value,
                             arithOperator, "PalletIds", "PalletIds")
             End Set
         End Property
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.PalletId)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.PalletId)> _
         <System.ComponentModel.DisplayName("False")> _
-        Default Public Property PalletId(Optional ByVal arithOperator As String = "=") As Int32
+        Public Property PalletId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 Return GetFilterValue(Of Int32)(TABLE_NAME, FieldNames.PalletId, 0)
             End Get
@@ -204,7 +204,7 @@ Public Class vw_UpdatePackPlantingsDataSource
             End Set
         End Property
 
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.PalletNumber)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.PalletNumber)> _
         Public Property PalletNumber(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.PalletNumber, "")
@@ -215,7 +215,7 @@ Public Class vw_UpdatePackPlantingsDataSource
             End Set
         End Property
 
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.ProductId)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.ProductId)> _
         Public Property ProductId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 Return GetFilterValue(Of Int32)(TABLE_NAME, FieldNames.ProductId, 0)
@@ -229,13 +229,13 @@ Public Class vw_UpdatePackPlantingsDataSource
         ''' Same column key as ProductId, so a list filter and a single-value filter both target
         ''' ProductId.
         ''' </summary>
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.ProductId)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.ProductId)> _
      Public WriteOnly Property ProductIds(Optional ByVal arithOperator As String = "=") As List(Of Int32)
             Set(ByVal Value As List(Of Int32))
                 SetFilter(TABLE_NAME, FieldNames.ProductId, DbType.Int32, Value, arithOperator, "ProductIds", "ProductIds")
             End Set
         End Property
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.ProductCode)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.ProductCode)> _
         Public Property ProductCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.ProductCode, "")
@@ -246,7 +246,7 @@ Public Class vw_UpdatePackPlantingsDataSource
             End Set
         End Property
 
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.ProductDescription)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.ProductDescription)> _
         Public Property ProductDescription(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.ProductDescription, "")
@@ -257,7 +257,7 @@ Public Class vw_UpdatePackPlantingsDataSource
             End Set
         End Property
 
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.PalletTypeId)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.PalletTypeId)> _
         Public Property PalletTypeId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 Return GetFilterValue(Of Int32)(TABLE_NAME, FieldNames.PalletTypeId, 0)
@@ -270,13 +270,13 @@ Public Class vw_UpdatePackPlantingsDataSource
         ''' <summary>
         ''' Same column key as PalletTypeId, whose value carries the PalletTypeID spelling.
         ''' </summary>
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.PalletTypeId)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.PalletTypeId)> _
     Public WriteOnly Property PalletTypeIds(Optional ByVal arithOperator As String = "=") As List(Of Int32)
             Set(ByVal Value As List(Of Int32))
                 SetFilter(TABLE_NAME, FieldNames.PalletTypeId, DbType.Int32, Value, arithOperator, "PalletTypeIds", "PalletTypeIds")
             End Set
         End Property
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.PalletTypeCode)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.PalletTypeCode)> _
         Public Property PalletTypeCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.PalletTypeCode, "")
@@ -287,7 +287,7 @@ Public Class vw_UpdatePackPlantingsDataSource
             End Set
         End Property
 
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.PalletTypeDescription)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.PalletTypeDescription)> _
         Public Property PalletTypeDescription(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.PalletTypeDescription, "")
@@ -298,7 +298,7 @@ Public Class vw_UpdatePackPlantingsDataSource
             End Set
         End Property
 
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.VarietyId)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.VarietyId)> _
         Public Property VarietyId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 Return GetFilterValue(Of Int32)(TABLE_NAME, FieldNames.VarietyId, 0)
@@ -311,14 +311,14 @@ Public Class vw_UpdatePackPlantingsDataSource
         ''' <summary>
         ''' Same column key as VarietyId; the setter adds a list of values against one column.
         ''' </summary>
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.VarietyId)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.VarietyId)> _
     Public WriteOnly Property VarietyIds(Optional ByVal arithOperator As String = "=") As List(Of Int32)
             Set(ByVal Value As List(Of Int32))
                 SetFilter(TABLE_NAME, FieldNames.VarietyId, DbType.Int32, Value,
                             arithOperator, "VarietyIds", "VarietyIds")
             End Set
         End Property
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.VarietyCode)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.VarietyCode)> _
         Public Property VarietyCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.VarietyCode, "")
@@ -329,7 +329,7 @@ Public Class vw_UpdatePackPlantingsDataSource
             End Set
         End Property
 
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.VarietyDescription)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.VarietyDescription)> _
         Public Property VarietyDescription(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.VarietyDescription, "")
@@ -340,7 +340,7 @@ Public Class vw_UpdatePackPlantingsDataSource
             End Set
         End Property
 
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.NumberOfPacks)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.NumberOfPacks)> _
         Public Property NumberOfPacks(Optional ByVal arithOperator As String = "=") As Decimal
             Get
                 Return GetFilterValue(Of Decimal)(TABLE_NAME, FieldNames.NumberOfPacks, 0)
@@ -351,7 +351,7 @@ Public Class vw_UpdatePackPlantingsDataSource
             End Set
         End Property
 
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.UnitWeight)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.UnitWeight)> _
         Public Property UnitWeight(Optional ByVal arithOperator As String = "=") As Decimal
             Get
                 Return GetFilterValue(Of Decimal)(TABLE_NAME, FieldNames.UnitWeight, 0)
@@ -362,7 +362,7 @@ Public Class vw_UpdatePackPlantingsDataSource
             End Set
         End Property
 
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.SupplierModuleId)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.SupplierModuleId)> _
         Public Property SupplierModuleId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 Return GetFilterValue(Of Int32)(TABLE_NAME, FieldNames.SupplierModuleId, 0)
@@ -376,13 +376,13 @@ Public Class vw_UpdatePackPlantingsDataSource
         ''' Same column key as SupplierModuleId; the setter adds a list of values against one
         ''' column.
         ''' </summary>
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.SupplierModuleId)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.SupplierModuleId)> _
         Public WriteOnly Property SupplierModuleIds(Optional ByVal arithOperator As String = "=") As List(Of Int32)
             Set(ByVal Value As List(Of Int32))
                 SetFilter(TABLE_NAME, FieldNames.SupplierModuleId, DbType.Int32, Value, arithOperator, "SupplierModuleIds", "SupplierModuleIds")
             End Set
         End Property
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.SupplierModuleCode)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.SupplierModuleCode)> _
         Public Property SupplierModuleCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.SupplierModuleCode, "")
@@ -393,7 +393,7 @@ Public Class vw_UpdatePackPlantingsDataSource
             End Set
         End Property
 
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.SupplierModuleDescription)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.SupplierModuleDescription)> _
         Public Property SupplierModuleDescription(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.SupplierModuleDescription, "")
@@ -404,7 +404,7 @@ Public Class vw_UpdatePackPlantingsDataSource
             End Set
         End Property
 
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.PlantingId)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.PlantingId)> _
         Public Property PlantingId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 Return GetFilterValue(Of Int32)(TABLE_NAME, FieldNames.PlantingId, 0)
@@ -417,14 +417,14 @@ Public Class vw_UpdatePackPlantingsDataSource
         ''' <summary>
         ''' Same column key as PlantingId; the setter adds a list of values against one column.
         ''' </summary>
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.PlantingId)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.PlantingId)> _
               Public WriteOnly Property PlantingIds(Optional ByVal arithOperator As String = "=") As List(Of Int32)
             Set(ByVal Value As List(Of Int32))
                 SetFilter(TABLE_NAME, FieldNames.PlantingId, DbType.Int32, Value,
                             arithOperator, "PlantingIds", "PlantingIds")
             End Set
         End Property
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.PlantingCode)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.PlantingCode)> _
         Public Property PlantingCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.PlantingCode, "")
@@ -435,7 +435,7 @@ Public Class vw_UpdatePackPlantingsDataSource
             End Set
         End Property
 
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.BatchId)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.BatchId)> _
         Public Property BatchId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 Return GetFilterValue(Of Int32)(TABLE_NAME, FieldNames.BatchId, 0)
@@ -448,13 +448,13 @@ Public Class vw_UpdatePackPlantingsDataSource
         ''' <summary>
         ''' Same column key as BatchId; the setter adds a list of values against one column.
         ''' </summary>
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.BatchId)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.BatchId)> _
         Public WriteOnly Property BatchIds(Optional ByVal arithOperator As String = "=") As List(Of Int32)
             Set(ByVal Value As List(Of Int32))
                 SetFilter(TABLE_NAME, FieldNames.BatchId, DbType.Int32, Value, arithOperator, "BatchIds", "BatchIds")
             End Set
         End Property
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.BatchCode)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.BatchCode)> _
         Public Property BatchCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.BatchCode, "")
@@ -465,7 +465,7 @@ Public Class vw_UpdatePackPlantingsDataSource
             End Set
         End Property
 
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.InwardsReceiptId)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.InwardsReceiptId)> _
         Public Property InwardsReceiptId(Optional ByVal arithOperator As String = "=") As Int32
             Get
                 Return GetFilterValue(Of Int32)(TABLE_NAME, FieldNames.InwardsReceiptId, 0)
@@ -479,13 +479,13 @@ Public Class vw_UpdatePackPlantingsDataSource
         ''' Same column key as InwardsReceiptId; the setter adds a list of values against one
         ''' column.
         ''' </summary>
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.InwardsReceiptId)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.InwardsReceiptId)> _
        Public WriteOnly Property InwardsReceiptIds(Optional ByVal arithOperator As String = "=") As List(Of Int32)
             Set(ByVal Value As List(Of Int32))
                 SetFilter(TABLE_NAME, FieldNames.InwardsReceiptId, DbType.Int32, Value, arithOperator, "InwardsReceiptIds", "InwardsReceiptIds")
             End Set
         End Property
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.PalletProductDescription)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.PalletProductDescription)> _
         Public Property PalletProductDescription(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.PalletProductDescription, "")
@@ -496,7 +496,7 @@ Public Class vw_UpdatePackPlantingsDataSource
             End Set
         End Property
 
-        <RadPropertyKeyAttribute(TABLE_NAME, FieldNames.PalletVarietyCode)> _
+        <RadPropertyKey(TABLE_NAME, FieldNames.PalletVarietyCode)> _
         Public Property PalletVarietyCode(Optional ByVal arithOperator As String = "=") As String
             Get
                 Return GetFilterValue(Of String)(TABLE_NAME, FieldNames.PalletVarietyCode, "")

@@ -109,7 +109,7 @@ Imports System.Runtime.Serialization
     Public Class FilterArguments : Inherits BaseFilterArguments
         <System.ComponentModel.DisplayName("False")>
         <RadPropertyKey("vw_VarietySubVariety", "VarietyId")>
-        Default Public Property VarietyId(Optional ByVal arithOperator As String = "=") As Integer
+        Public Property VarietyId(Optional ByVal arithOperator As String = "=") As Integer
             Get
                 ' Nothing is passed as Integer, so the default argument here is 0.
                 Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.VarietyId, Nothing)

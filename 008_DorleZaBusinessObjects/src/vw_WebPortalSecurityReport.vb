@@ -81,7 +81,7 @@ Public Class vw_WebPortalSecurityReport
     ''' </summary>
     <System.ComponentModel.DisplayName("False")> _
     <RadPropertyKey("vw_WebPortalSecurityReport", "WebPortalUserId")> _
-    Default Property WebPortalUserId(Optional ByVal arithOperator As String = "=") As Int32
+    Property WebPortalUserId(Optional ByVal arithOperator As String = "=") As Int32
       Get
         Return GetFilterValue(Of Int32)(vw_WebPortalSecurityReport.TABLE_NAME, vw_WebPortalSecurityReport.FieldNames.WebPortalUserId, 0)
       End Get

@@ -90,8 +90,8 @@ Public Class AlratraDataExport
 
             RaiseReportProgress(0, "Beginning ALRATRA upload" & vbCrLf)
 
-            Dim bytes As Byte() = Util.CompressFileToBytes(fileAndPath)
-            Dim contents As String = Util.DeCompressBytesToString(bytes)
+            Dim bytes As Byte() = BusinessObjects.Util.CompressFileToBytes(fileAndPath)
+            Dim contents As String = BusinessObjects.Util.DeCompressBytesToString(bytes)
             ' The compressed file bytes are sent. On failure, res carries the service's
             ' message, which becomes the thrown exception's text.
             Dim success As Boolean = uploadClient.UpdatePackhouseData(AppRegistry.AlratraUserName, AppRegistry.AlratraPassword, FileName, bytes, res)

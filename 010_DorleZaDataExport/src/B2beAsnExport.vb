@@ -136,7 +136,7 @@ Public Class B2beAsnExport
         Dim ediExp As New EdiExportFormat(_sysArgs)
         ' Throws if the B2Be export format record cannot be opened. Its URL, credentials, folder
         ' and SSL/test flags are copied at the end of this method.
-        Dim openResult As IMethodResult = ediExp.OpenRecord(ExportFormat.B2be)
+        Dim openResult As IMethodResult = ediExp.OpenRecord(EdiExportFormat.EdiExportFormatIndex.B2BeExport)
         If openResult.Result <> IMethodResult.MethodResultStatus.Success Then
             Throw New Exception("Error opening EDI Export Format for B2Be.")
         End If

@@ -15,10 +15,10 @@ Imports Torvovia.Interfaces
 Public MustInherit Class BaseCustomFileExport
     Implements ICustomFileExport, IDisposable
 
-    Protected ReadOnly Property SysArgs As ISystemArguments
-    Protected Friend ReadOnly Property KeyId As Integer
+    Protected ReadOnly Property SysArgs As ISystemArguments Implements ICustomFileExport.SysArgs
+    Protected Friend ReadOnly Property KeyId As Integer Implements ICustomFileExport.KeyId
     Public Property FileStream As Stream Implements ICustomFileExport.FileStream
-    Protected Property CustomFileFormatId As Integer
+    Protected Property CustomFileFormatId As Integer Implements ICustomFileExport.CustomFileFormatId
     Private _CustomFileFormat As CustomFileFormat
     Public Property Ids As IEnumerable(Of Integer) Implements ICustomFileExport.Ids
 
@@ -72,7 +72,7 @@ Public MustInherit Class BaseCustomFileExport
         End Select
     End Function
 
-    Public Function CreateFile() As IMethodResult
+    Public Function CreateFile() As IMethodResult Implements ICustomFileExport.CreateFile
         Try
             ' Stays Pass for file types other than 1 and 2, in which case no file is built and
             ' FileStream is not set.

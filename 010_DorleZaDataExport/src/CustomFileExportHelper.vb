@@ -66,20 +66,20 @@ Partial Public Class CustomFileExportHelper
 
         Select Case deliveryMethod.EdiDeliveryMethodTypeId
 
-            Case EdiDeliveryMethodType.EdiDeliveryMethodTypeIndex.PendingEmail
+            Case EdiDeliveryMethodType.EdiDeliveryMethodTypeIndex.Email
                 result = ExportUsingEmail(instance, deliveryMethod, emailDelegate, additionalFiles)
 
-            Case EdiDeliveryMethodType.EdiDeliveryMethodTypeIndex.PendingManualExport
+            Case EdiDeliveryMethodType.EdiDeliveryMethodTypeIndex.FileExport
                 result = ExportFile(instance, deliveryMethod.ExportFolder)
 
-            Case EdiDeliveryMethodType.EdiDeliveryMethodTypeIndex.PendingFTPExport
+            Case EdiDeliveryMethodType.EdiDeliveryMethodTypeIndex.Ftp
                 result = ExportUsingFTP(instance, deliveryMethod)
 
-            Case EdiDeliveryMethodType.EdiDeliveryMethodTypeIndex.PendingManualEmail
+            Case EdiDeliveryMethodType.EdiDeliveryMethodTypeIndex.FileExportAndEmail
                 result = ExportUsingEmail(instance, deliveryMethod, emailDelegate, additionalFiles)
                 If result.IsSuccessful Then result = ExportFile(instance, deliveryMethod.ExportFolder)
 
-            Case EdiDeliveryMethodType.EdiDeliveryMethodTypeIndex.PendingFTPEmail
+            Case EdiDeliveryMethodType.EdiDeliveryMethodTypeIndex.FtpAndEmail
                 result = ExportUsingEmail(instance, deliveryMethod, emailDelegate, additionalFiles)
                 If result.IsSuccessful Then result = ExportUsingFTP(instance, deliveryMethod)
         End Select
@@ -186,7 +186,7 @@ Partial Public Class CustomFileExportHelper
         Dim exportFilePath As String
         Try
             Dim fileName As String = instance.GetFileName
-            Dim sanitisedFileName As String = Util.SanitizeFileName(fileName)
+            Dim sanitisedFileName As String = BusinessObjects.Util.SanitizeFileName(fileName)
             exportFilePath = IO.Path.Combine(exportFolder, sanitisedFileName)
             'Save file
             Using fs = New IO.FileStream(exportFilePath, IO.FileMode.Create)
@@ -236,7 +236,7 @@ Partial Public Class CustomFileExportHelper
         End If
 
         Dim fileName As String = instance.GetFileName
-        Dim sanitisedFileName As String = Util.SanitizeFileName(fileName)
+        Dim sanitisedFileName As String = BusinessObjects.Util.SanitizeFileName(fileName)
 
         exportResult = FtpFileUploader.UploadFileUsingSFTP(instance.FileStream, sanitisedFileName,
                                     deliveryMethod.EdiUrl, deliveryMethod.EdiUserName,
@@ -274,15 +274,15 @@ Partial Public Class CustomFileExportHelper
                 Dim childFileExport As ICustomFileExport
 
                 Select Case customFileFormatExportSourceId
-                    Case DocumentType.DocumentTypeIndex.PurchaseOrder
+                    Case CustomFileFormatExportSource.CustomFileFormatExportSourceIndex.PurchaseOrders
                         childFileExport = New PurchaseOrderCustomFileExport(parent.SysArgs, parent.Ids, row.NzInt("CustomFileFormatId"))
-                    Case DocumentType.DocumentTypeIndex.PackagingPurchaseOrder
+                    Case CustomFileFormatExportSource.CustomFileFormatExportSourceIndex.PackagingPurchaseOrders
                         childFileExport = New PackagingPurchaseOrderCustomFileExport(parent.SysArgs, parent.Ids.ToList(), row.NzInt("CustomFileFormatId"))
-                    Case DocumentType.DocumentTypeIndex.SalesInvoice
+                    Case CustomFileFormatExportSource.CustomFileFormatExportSourceIndex.SalesInvoice
                         childFileExport = New SalesInvoiceCustomFileExport(parent.SysArgs, parent.Ids.ToList(), row.NzInt("CustomFileFormatId"))
-                    Case DocumentType.DocumentTypeIndex.DebitInvoice
+                    Case CustomFileFormatExportSource.CustomFileFormatExportSourceIndex.DebitInvoice
                         childFileExport = New DebitInvoiceCustomFileExport(parent.SysArgs, parent.Ids.ToList(), row.NzInt("CustomFileFormatId"))
-                    Case DocumentType.DocumentTypeIndex.CreditInvoice
+                    Case CustomFileFormatExportSource.CustomFileFormatExportSourceIndex.CreditInvoice
                         childFileExport = New CreditInvoiceCustomFileExport(parent.SysArgs, parent.Ids.ToList(), row.NzInt("CustomFileFormatId"))
                     Case Else
                         Continue For
@@ -299,5 +299,24 @@ Partial Public Class CustomFileExportHelper
     End Function
 
 #End Region ' Export Methods
+
+#Region "Private Methods"
+
+    ''' <summary>
+    ''' True for the delivery method types that email the file: alone, or with an FTP upload or a
+    ''' saved file.
+    ''' </summary>
+    Private Shared Function IsEmailDeliveryMethod(ByVal deliveryMethodTypeId As Integer) As Boolean
+        Select Case deliveryMethodTypeId
+            Case EdiDeliveryMethodType.EdiDeliveryMethodTypeIndex.Email,
+                 EdiDeliveryMethodType.EdiDeliveryMethodTypeIndex.FtpAndEmail,
+                 EdiDeliveryMethodType.EdiDeliveryMethodTypeIndex.FileExportAndEmail
+                Return True
+            Case Else
+                Return False
+        End Select
+    End Function
+
+#End Region
 
 End Class

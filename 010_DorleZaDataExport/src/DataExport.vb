@@ -4,7 +4,7 @@ Imports DorleZa.BusinessObjects.CsvFileWriter
 Imports DorleZa.Interfaces
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 Imports System.Data.SqlClient
 Imports DorleZa.BusinessObjects.GSTModeHelper
 

@@ -1,6 +1,6 @@
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 Imports Torvovia.Core.RadExtensions
 
 Imports System.IO

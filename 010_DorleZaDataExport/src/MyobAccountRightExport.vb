@@ -250,7 +250,7 @@ Public Class MyobAccountRightExport
 
 	Private Function GetBCTIData(ids As List(Of Object)) As DataTable
 
-		Dim criteria As New ReportDataFactory.SupplierPaymentInvoiceCriteriaArguments
+		Dim criteria As New BusinessObjects.ReportDataFactory.SupplierPaymentInvoiceCriteriaArguments
 
 		Dim paymentInvoiceArgs As New vw_PaymentInvoiceCosts.FilterArguments
 
@@ -267,7 +267,7 @@ Public Class MyobAccountRightExport
 
 		paymentInvoiceArgs.PaymentInvoiceIds("=") = ids.ConvertAll(Of Integer)(Function(x) CType(x, Integer))
 
-		Dim invoiceData As DataTable = ReportDataFactory.GetSupplierPaymentInvoiceDataSource(_sysArgs, criteria)
+		Dim invoiceData As DataTable = BusinessObjects.ReportDataFactory.GetSupplierPaymentInvoiceDataSource(_sysArgs, criteria)
 		' These columns are filled with defaults here and overwritten below for cost rows.
 		invoiceData.Columns.Add(New DataColumn("IsCost", GetType(Boolean)) With {.DefaultValue = False})
 		invoiceData.Columns.Add(New DataColumn("Account No", GetType(String)) With {.DefaultValue = AccountNo})

@@ -73,7 +73,7 @@ Public Class PackrunSummaryExport
 
     Private Shared Function GetTippedSummaryData(sysArgs As ISystemArguments) As DataTable
         Dim args As New vw_GardeLinTippedPackrunSummaryData.FilterArguments
-        args.PackrunStatusId([Operator].EqualTo) = PackrunStatusIdEnum.Complete
+        args.PackrunStatusId([Operator].EqualTo) = PackrunStatus.PackrunStatusIndex.Completed
         args.TippedSummaryExportedToGardeLin([Operator].EqualTo) = False
         Dim dt As DataTable = New vw_GardeLinTippedPackrunSummaryData(sysArgs).ListAsDataTable(args)
         dt.TableName = "TippedPackrunSummaryData"

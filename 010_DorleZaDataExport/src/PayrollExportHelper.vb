@@ -47,10 +47,10 @@ Public Class PayrollExportHelper
         Select Case deliveryMethod.EdiDeliveryMethodTypeId
 
             ' File delivery writes to the delivery method's own folder, not to payrollFolder.
-            Case EdiDeliveryMethodTypeIdEnum.File
+            Case EdiDeliveryMethodType.EdiDeliveryMethodTypeIndex.FileExport
                 result = CreateCsvFile(sysArgs, dataSet, deliveryMethod.ExportFolder, fileName)
 
-            Case EdiDeliveryMethodTypeIdEnum.Sftp
+            Case EdiDeliveryMethodType.EdiDeliveryMethodTypeIndex.Ftp
                 result = ExportUsingFTP(sysArgs, dataSet, deliveryMethod, fileName)
 
             Case Else
@@ -84,7 +84,7 @@ Public Class PayrollExportHelper
             Dim result = CreateCsvFile(sysArgs, dataSet, memoryStream:=memoryStream)
             If Not result.IsSuccessful Then Return result
 
-            Util.SanitizeFileName(fileName)
+            BusinessObjects.Util.SanitizeFileName(fileName)
             result = FtpFileUploader.UploadFileUsingSFTP(memoryStream, fileName, deliveryMethod.EdiUrl,
                                                     deliveryMethod.EdiUserName, deliveryMethod.EdiPassword, deliveryMethod.ExportFolder,
                                                     deliveryMethod.UseTls)

@@ -106,7 +106,7 @@ Public Class XeroExport
         args.Ids("=") = ids
         ' Payment invoices are excluded here because GetBCTIData supplies them; lines priced at
         ' zero or below are skipped.
-        args.TypeId("<>") = Util.InvoiceType.Payment_Invoice
+        args.TypeId("<>") = BusinessObjects.Util.InvoiceType.Payment_Invoice
         args.UnitPrice(">") = 0
 
         Dim saleDt = invoiceData.ListAsDataTable(args, False)
@@ -179,14 +179,14 @@ Public Class XeroExport
             If grp(0)("GSTApplicable") Then newRow("*TaxType") = "GST"
 
             Select Case grp.Key.Type
-                Case Util.InvoiceType.Debit_Note
+                Case BusinessObjects.Util.InvoiceType.Debit_Note
                     newRow("*InvoiceDate") = CDate(grp(0)("OrderDate")).ToShortDateString
                     newRow("*DueDate") = CDate(grp(0)("OrderDate")).ToShortDateString
                     ' Keeps the text before the first "/", e.g. "1234/2" becomes "INV-1234". A
                     ' number with no "/" makes Substring throw.
                     newRow("*InvoiceNumber") = $"INV-{CStr(grp(0)("InvoiceNumber")).Substring(0, CStr(grp(0)("InvoiceNumber")).IndexOf("/"))}"
                     newRow("*Description") = grp(0)("VarietyDescription")
-                Case Util.InvoiceType.Credit_Note
+                Case BusinessObjects.Util.InvoiceType.Credit_Note
                     Dim credit As New CreditNote
                     credit.OpenRecord(grp(0)("Id"))
                     Dim nextWeek = credit.Order.OrderDate
@@ -195,7 +195,7 @@ Public Class XeroExport
                     ' Removes every "/", e.g. "1234/2" becomes "INVCRE-12342".
                     newRow("*InvoiceNumber") = $"INVCRE-{CStr(grp(0)("InvoiceNumber")).Replace("/", "")}"
                     newRow("*Description") = grp(0)("VarietyDescription")
-                Case Util.InvoiceType.Charge
+                Case BusinessObjects.Util.InvoiceType.Charge
                     Dim Charge As New DebitNote
                     Charge.OpenRecord(grp(0)("Id"))
                     Dim nextWeek = Charge.Order.OrderDate
@@ -203,7 +203,7 @@ Public Class XeroExport
                     newRow("*DueDate") = nextWeek.ToShortDateString
                     newRow("*InvoiceNumber") = $"INVDEB-{CStr(grp(0)("InvoiceNumber")).Replace("/", "")}"
                     newRow("*Description") = grp(0)("VarietyDescription")
-                Case Util.InvoiceType.Payment_Invoice
+                Case BusinessObjects.Util.InvoiceType.Payment_Invoice
                     newRow("*InvoiceNumber") = $"RCTI-{CStr(grp(0)("InvoiceNumber"))}"
                     newRow("*InvoiceDate") = CDate(grp(0)("InvoiceDate")).ToShortDateString
                     newRow("*DueDate") = CDate(grp(0)("InvoiceDate")).ToShortDateString
@@ -240,7 +240,7 @@ Public Class XeroExport
         bctiDt.Columns.Add(New DataColumn("GSTApplicable", GetType(Boolean)) With {.DefaultValue = False})
         bctiDt.Columns.Add(New DataColumn("InvoiceNumber", GetType(String)) With {.DefaultValue = ""})
         bctiDt.Columns.Add(New DataColumn("InvoiceDate", GetType(Date)) With {.DefaultValue = Torvovia.Interfaces.Constants.EmptyDateValue})
-        bctiDt.Columns.Add(New DataColumn("TypeId", GetType(Integer)) With {.DefaultValue = Util.InvoiceType.Payment_Invoice})
+        bctiDt.Columns.Add(New DataColumn("TypeId", GetType(Integer)) With {.DefaultValue = BusinessObjects.Util.InvoiceType.Payment_Invoice})
         bctiDt.Columns.Add(New DataColumn("IsSale", GetType(Boolean)) With {.DefaultValue = True})
         For Each grp In bctiDt.AsEnumerable.GroupBy(Function(g) g("PaymentInvoiceId"))
 
@@ -258,7 +258,7 @@ Public Class XeroExport
 
         Dim costDt = New vw_PaymentInvoiceCosts(_sysArgs).ListAsDataTable(costArgs)
         costDt.Columns.Add(New DataColumn("costLineGSTApplicable", GetType(Boolean)) With {.DefaultValue = False})
-        costDt.Columns.Add(New DataColumn("TypeId", GetType(Integer)) With {.DefaultValue = Util.InvoiceType.Payment_Invoice})
+        costDt.Columns.Add(New DataColumn("TypeId", GetType(Integer)) With {.DefaultValue = BusinessObjects.Util.InvoiceType.Payment_Invoice})
         costDt.Columns.Add(New DataColumn("IsSale", GetType(Boolean)) With {.DefaultValue = False})
 
         For Each row In costDt.Rows

@@ -3,7 +3,7 @@ Imports FPMGardeLinWebApiCommunication
 Imports DorleZa.BusinessObjects
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 
 ''' <summary>
 ''' Reads customer ledger entries from the accounting API and copies each entry's balance onto an

@@ -3,7 +3,7 @@ Imports FPMGardeLinWebApiCommunication
 Imports DorleZa.BusinessObjects
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 
 ''' <summary>
 ''' Copies price groups from the accounting API into customer groups, keyed on the group code.

@@ -23,7 +23,7 @@ Public Class BCImport
     Public CancelImport As Boolean = False
     Public TablesToImport As List(Of String)
     Private client As New System.Net.Http.HttpClient
-    Private _suppliers As IEnumerable(Of Vendor) = Nothing
+    Private _suppliers As IEnumerable(Of BusinessCentral.Json.Vendor) = Nothing
 
 
     Event MessageChanged(ByVal message As String)
@@ -120,7 +120,7 @@ Public Class BCImport
         End If
         Return bcSupplier.CreateAndUpdateSuppliers(_suppliers)
     End Function
-    Public Sub CreateSupplierData(vendors As List(Of Vendor))
+    Public Sub CreateSupplierData(vendors As List(Of BusinessCentral.Json.Vendor))
         Dim bcSupplier As New BCSupplier(_sysArgs, Token, BusinessCentralAPIURL, CompanyName, Me)
         Dim result = bcSupplier.CreateAndUpdateSuppliers(vendors)
         ' Packaging suppliers are updated even if the supplier update failed. If both fail,

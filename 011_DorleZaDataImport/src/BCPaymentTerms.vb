@@ -4,7 +4,7 @@ Imports DorleZa.BusinessObjects
 Imports Newtonsoft.Json
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 
 ''' <summary>
 ''' Copies payment terms from the accounting API, turning each due date formula into a day count

@@ -3,7 +3,7 @@ Imports FPMGardeLinWebApiCommunication
 Imports DorleZa.BusinessObjects
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 
 ''' <summary>
 ''' Imports ship-to addresses for one customer into entity addresses. It reports through a
@@ -123,4 +123,17 @@ Public Class BCShipToAddress
 End Class
 Public Class BcShipToAddressResponse
     Property value As BcShipToAddressJSON()
+End Class
+Public Class BcShipToAddressJSON
+    Property code As String
+    Property customerNo As String
+    Property name As String
+    Property address As String
+    Property address2 As String
+    Property city As String
+    Property county As String
+    Property postCode As String
+    Property countryRegionCode As String
+    Property locationCode As String
+    Property shippingAgentCode As String
 End Class

@@ -309,7 +309,7 @@ Public MustInherit Class BaseCustomFileImport
         For Each dr As DataRow In dataTable.AsEnumerable.Except(keepList)
             ' Except keeps the rows in file order.
             Dim newRow = returnDataTable.NewRow
-            For Each data As Tuple(Of DataColumn, Object) In dr.ZipColumnsAndValues
+            For Each data As Tuple(Of DataColumn, Object) In BusinessObjects.Util.ZipColumnsAndValues(dr)
                 If data.Item1.ExtendedProperties.ContainsKey(ExtendedDataColumnPropertyNames.ImportFieldName) Then
                     Dim newFieldName = data.Item1.ExtendedProperties(ExtendedDataColumnPropertyNames.ImportFieldName)
                     If returnDataTable.Columns.Contains(newFieldName) Then

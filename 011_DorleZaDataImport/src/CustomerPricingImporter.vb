@@ -4,7 +4,7 @@ Imports Torvovia.Interfaces
 Imports System.Data.Common
 Imports System.IO
 Imports DorleZa.BusinessObjects
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 
 
 ''' <summary>

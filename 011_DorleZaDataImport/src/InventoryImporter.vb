@@ -3,7 +3,7 @@ Imports System.Data.Common
 Imports DorleZa.BusinessObjects
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 Imports DorleZa.Interfaces
 Imports DorleZa.Interfaces.DorleZaConstants
 Imports Microsoft.Practices.EnterpriseLibrary.Data

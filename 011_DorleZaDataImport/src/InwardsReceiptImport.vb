@@ -99,8 +99,8 @@ Public Class InwardsReceiptImport
                     appReg.NextReceiptNumber = receiptNumber + 1
                     firstRriDr = receiptGroup.First
                     .InwardsReceiptNumber = CStr(receiptNumber)
-                    .SupplierId = Util.GetBusinessObjectId(Of Supplier)(ImportFieldNames.SupplierCode, receiptGroup.Key, False)
-                    .TransportCompanyId = Util.GetBusinessObjectId(Of TransportCompany)(ImportFieldNames.TransportCompanyCode, receiptGroup.First.NzStr(ImportFieldNames.TransportCompanyCode), False)
+                    .SupplierId = BusinessObjects.Util.GetBusinessObjectId(Of Supplier)(ImportFieldNames.SupplierCode, receiptGroup.Key, False)
+                    .TransportCompanyId = BusinessObjects.Util.GetBusinessObjectId(Of TransportCompany)(ImportFieldNames.TransportCompanyCode, receiptGroup.First.NzStr(ImportFieldNames.TransportCompanyCode), False)
                     .Truck = receiptGroup.First.NzStr(ImportFieldNames.Truck)
                     .Driver = receiptGroup.First.NzStr(ImportFieldNames.Driver)
 

@@ -101,3 +101,7 @@ End Class
 Public Class BcTransportCompanyResponse
     Public Property value() As BcTransportCompanyJSON()
 End Class
+Public Class BcTransportCompanyJSON
+    Property code As String
+    Property name As String
+End Class

@@ -336,20 +336,21 @@ methodExit:
                 errorMessage = "Order has been priced"
             Else
                 orderId = orders.Where(Function(row As DataRow) row("OrderNumber") = orderNumber).Select(Function(row As DataRow) row("OrderID")).First
+                Dim foundOrderId As Integer = orderId
                 Dim dispatches = dispatchData.AsEnumerable
-                If dispatches.Where(Function(row As DataRow) row.NzInt("OrderID") = orderId).Any(Function(row As DataRow) row("Exported")) Then
+                If dispatches.Where(Function(row As DataRow) row.NzInt("OrderID") = foundOrderId).Any(Function(row As DataRow) row("Exported")) Then
                     errorMessage = "Dispatch has already been exported"
                 Else
                     Dim orderLines = orderLineData.AsEnumerable
-                    If orderLines.Where(Function(row As DataRow) row.NzInt("OrderID") = orderId AndAlso
+                    If orderLines.Where(Function(row As DataRow) row.NzInt("OrderID") = foundOrderId AndAlso
                                            productIdsThatMatchProductCode.Contains(row.NzInt("ProductID"))).Count = 0 Then
                         errorMessage = "Can't find Product"
                     Else
-                        Dim ordersWhereSufficientQuantityExists = orderLines.Where(Function(row As DataRow) row.NzInt("OrderID") = orderId AndAlso
+                        Dim ordersWhereSufficientQuantityExists = orderLines.Where(Function(row As DataRow) row.NzInt("OrderID") = foundOrderId AndAlso
                                            productIdsThatMatchProductCode.Contains(row.NzInt("ProductID")) AndAlso
                                            productIdsThatMatchPackTypes.AsEnumerable.Any(Function(packType As ProductHandlingUnitMatch) packType.ProductId = row.NzInt("ProductID")))
 
-                        Dim ordersWhereFollowingQuantitySoldExists = orderLines.Where(Function(row As DataRow) row.NzInt("OrderID") = orderId AndAlso
+                        Dim ordersWhereFollowingQuantitySoldExists = orderLines.Where(Function(row As DataRow) row.NzInt("OrderID") = foundOrderId AndAlso
                                            productIdsThatMatchProductCode.Contains(row.NzInt("ProductID")) AndAlso
                                            productIdsThatMatchPackTypes.AsEnumerable.Any(Function(packType As ProductHandlingUnitMatch) packType.ProductId = row.NzInt("ProductID")) AndAlso
                                            row.Item("Quantity") = quantity)

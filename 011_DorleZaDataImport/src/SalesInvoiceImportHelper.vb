@@ -1,9 +1,8 @@
 Imports System.ComponentModel
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.Interfaces.IMethodResult
+Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 Imports DorleZa.BusinessObjects.SalesInvoiceFileImportFormat.SalesInvoiceFileImportFormatIndex
-Imports Torvovia.Interfaces.ISystemArguments
 
 
 Public Class SalesInvoiceImportHelper

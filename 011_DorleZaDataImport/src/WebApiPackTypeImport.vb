@@ -13,7 +13,7 @@ Public Class WebApiPackTypeImport
 
   Public Event RecordSaved As IGardeLinWebApiMasterDataImporter.RecordSavedEventHandler Implements IGardeLinWebApiMasterDataImporter.RecordSaved
 
-  Public Sub ImportData(sysArgs As ISystemArguments, masterData As WebApiMasterDataManager, Optional trans As Data.Common.DbTransaction = Nothing) Implements IGardeLinWebApiMasterDataImporter.ImportData
+  Public Sub ImportData(sysArgs As ISystemArguments, masterData As WebApiMasterDataManager, Optional trans As System.Data.Common.DbTransaction = Nothing) Implements IGardeLinWebApiMasterDataImporter.ImportData
 
     If masterData.PackTypes IsNot Nothing Then
       Dim result As IMethodResult
@@ -73,7 +73,7 @@ Public Class WebApiPackTypeImport
   ''' exception is thrown. Otherwise the material is matched by code or added. Returns the saved
   ''' ID and throws on any failure.
   ''' </summary>
-  Private Function CreatePackagingMaterial(sysArgs As ISystemArguments, jsonObject As PackTypeJson, packagingMaterialId As Integer, trans As Data.Common.DbTransaction) As Integer
+  Private Function CreatePackagingMaterial(sysArgs As ISystemArguments, jsonObject As PackTypeJson, packagingMaterialId As Integer, trans As System.Data.Common.DbTransaction) As Integer
     Dim result As IMethodResult
     Dim packagingMaterial As New BusinessObjects.PackagingMaterial(sysArgs, trans)
 

@@ -107,19 +107,4 @@ Partial Public Class ConsignmentTransportNote
 
 #End Region
 
-#Region " Properties "
-
-    ''' <summary>
-    ''' Private and with no initializer, so it holds 0 until code in this class assigns it. A zero
-    ''' must not be mistaken for a real despatch.
-    ''' </summary>
-    Private Property despatchId As Int32
-
-    ''' <summary>
-    ''' Defaults to False, so the packaging summary is off unless this class turns it on.
-    ''' </summary>
-    Private Property showPackagingSummaryOnStandardConsignmentNote As Boolean
-
-#End Region
-
 End Class

@@ -28,24 +28,6 @@ Partial Public Class ConsignmentTransportNoteBelneFen
     Friend WithEvents XrLabel5 As DevExpress.XtraReports.UI.XRLabel
     Friend WithEvents XrLabel6 As DevExpress.XtraReports.UI.XRLabel
     Friend WithEvents lblSourceAddress1 As DevExpress.XtraReports.UI.XRTableCell
-    Friend WithEvents lblSourceAddress2 As DevExpress.XtraReports.UI.XRTableCell
-    Friend WithEvents lblSourceAddress3 As DevExpress.XtraReports.UI.XRTableCell
-    Friend WithEvents lblDestinationAddress1 As DevExpress.XtraReports.UI.XRTableCell
-    Friend WithEvents lblDestinationAddress2 As DevExpress.XtraReports.UI.XRTableCell
-    Friend WithEvents lblDestinationAddress3 As DevExpress.XtraReports.UI.XRTableCell
-    Friend WithEvents XrTableCell6 As DevExpress.XtraReports.UI.XRTableCell
-    Friend WithEvents lblFreightCharges As DevExpress.XtraReports.UI.XRTableCell
-    Friend WithEvents lblGST As DevExpress.XtraReports.UI.XRTableCell
-    Friend WithEvents XrTableCell23 As DevExpress.XtraReports.UI.XRTableCell
-    Friend WithEvents lblTotalPallets As DevExpress.XtraReports.UI.XRTableCell
-    Friend WithEvents subPackType As DevExpress.XtraReports.UI.XRSubreport
-    Friend WithEvents subPalletType As DevExpress.XtraReports.UI.XRSubreport
-    Friend WithEvents srHandlingUnitSummary As DevExpress.XtraReports.UI.XRSubreport
-    Friend WithEvents srPalletSummary As DevExpress.XtraReports.UI.XRSubreport
-    Friend WithEvents xrtPalletSummary As DevExpress.XtraReports.UI.XRTable
-    Friend WithEvents lblPalletsOut As DevExpress.XtraReports.UI.XRTableCell
-    Friend WithEvents lblTotalPalletQuantity As DevExpress.XtraReports.UI.XRLabel
-    Friend WithEvents tbrowFreightCN As DevExpress.XtraReports.UI.XRTableRow
 
     Private _sysArgs As ISystemArguments
     Private Property despatchId As Integer

@@ -15,7 +15,7 @@ Public Class DalrovelCreditNote
     Private _gstMode As GSTModeHelper.GSTMode
     Private _hasPackagingSummary As Boolean
     Private _defaultCurrencyId As Integer
-    Private _creditNote As CreditNote
+    Private _creditNote As BusinessObjects.CreditNote
 
     Public Sub New(ByVal sysArgs As ISystemArguments)
         MyBase.New()
@@ -28,7 +28,7 @@ Public Class DalrovelCreditNote
         ' DataSource must be a DataTable by the time the header prints. The designer assigns the
         ' dataset, so it has to be replaced first or this cast throws.
         Dim dt = DirectCast(DataSource, DataTable)
-        _creditNote = New CreditNote(_sysArgs)
+        _creditNote = New BusinessObjects.CreditNote(_sysArgs)
         ' The credit note ID comes from the first row only, so every row must belong to one credit
         ' note. An empty table throws here.
         Dim creditNoteId = RadExtensions.NzInt(dt.Rows(0), "CreditNoteID")

@@ -126,7 +126,7 @@ Public Class DebitSummaryReport
     End Function
 
     ' Format the rate as a number or currency
-    Private Sub lblRowRate_BeforePrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs)
+    Private Sub lblRowRate_BeforePrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles lblRowRate.BeforePrint
         Try
 
             Dim cell As DevExpress.XtraReports.UI.XRTableCell = DirectCast(sender, DevExpress.XtraReports.UI.XRTableCell)

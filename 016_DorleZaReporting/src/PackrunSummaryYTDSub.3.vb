@@ -83,7 +83,7 @@ Partial Public Class PackrunSummaryYTDSub
         ' This setting replaces the received weight with PackedWeight summed over every row, waste
         ' rows included.
         If BusinessObjects.Registry.AppReg(mSysArgs).TippedWeightFromPackedWeight Then
-            totalKgPacked = _ytdData.Sum(Function(row) row.NzDec("PackedWeight"))
+            totalKgPacked = _ytdData.AsEnumerable.Sum(Function(row) row.NzDec("PackedWeight"))
         End If
 
         lblYtdBinsReceived.Text = Format(packedKg, "#,0.00")
@@ -96,7 +96,7 @@ Partial Public Class PackrunSummaryYTDSub
             lblYtdAvgKgs.Text = 0
         End If
 
-        Dim packedRows As EnumerableRowCollection(Of DataRow) = _ytdData.Where(Function(x) x("isWaste") = False)
+        Dim packedRows As EnumerableRowCollection(Of DataRow) = _ytdData.AsEnumerable.Where(Function(x) x("isWaste") = False)
         Dim units As Decimal = packedRows.Sum(Function(x) x.NzDec("PackedQuantity"))
         Dim bin As Decimal = packedRows.Sum(Function(x) x.NzDec("PackedWeight"))
         Dim rowTces As Decimal = CalculateTces(packedRows)
@@ -105,7 +105,7 @@ Partial Public Class PackrunSummaryYTDSub
         lblYtdTotalMarketableKgs.Text = Format(bin, "#,0.00")
         lblYtdTotalMarketableTces.Text = Format(rowTces, "#,0.00")
 
-        Dim wasteRows As EnumerableRowCollection(Of DataRow) = _ytdData.Where(Function(x) x("isWaste") = True)
+        Dim wasteRows As EnumerableRowCollection(Of DataRow) = _ytdData.AsEnumerable.Where(Function(x) x("isWaste") = True)
         Dim rejectKgs As Decimal = wasteRows.Sum(Function(x) x.NzDec("PackedWeight"))
 
         Dim rejectTces As Decimal = CalculateTces(wasteRows)
@@ -118,13 +118,13 @@ Partial Public Class PackrunSummaryYTDSub
         lblYtdRejectTCEs.Text = Format(rejectTces, "#,0.00")
 
 
-        Dim totalPackedKgs As Decimal = _ytdData.Sum(Function(row) row.NzDec("PackedWeight"))
+        Dim totalPackedKgs As Decimal = _ytdData.AsEnumerable.Sum(Function(row) row.NzDec("PackedWeight"))
 
         lblYTDTotalWeightKgs.Text = Format(totalPackedKgs, "#,0.00")
 
         ' Class rows are picked by Tag, while the marketable and reject totals above are split by
         ' isWaste.
-        Dim class1Rows As EnumerableRowCollection(Of DataRow) = _ytdData.Where(Function(x) x("Tag") = "1")
+        Dim class1Rows As EnumerableRowCollection(Of DataRow) = _ytdData.AsEnumerable.Where(Function(x) x("Tag") = "1")
 
         If class1Rows.Count > 0 AndAlso packedKg > 0 Then
             ' Class trays per bin are the summed TCEs divided by bins received, so 440 trays over
@@ -134,7 +134,7 @@ Partial Public Class PackrunSummaryYTDSub
             lblYtdClass1Tces.Text = 0
         End If
 
-        Dim class2Rows As EnumerableRowCollection(Of DataRow) = _ytdData.Where(Function(x) x("Tag") = "2")
+        Dim class2Rows As EnumerableRowCollection(Of DataRow) = _ytdData.AsEnumerable.Where(Function(x) x("Tag") = "2")
 
         If class2Rows.Count > 0 AndAlso packedKg > 0 Then
             lblYtdClass2Tces.Text = Format(class2Rows.Sum(Function(y) CInt(y("TCEs"))) / packedKg, "#0.0")

@@ -40,6 +40,17 @@ Partial Public Class PackrunSummaryYTDSub
     Friend WithEvents lblYtdKg As DevExpress.XtraReports.UI.XRTableCell
     Friend WithEvents lblYtdPercentage As DevExpress.XtraReports.UI.XRTableCell
 
+    ''' <summary>
+    ''' Summary over year-to-date rows that the caller has already fetched; packrunId picks the
+    ''' current-run rows among them. The caller binds the same rows as DataSource.
+    ''' </summary>
+    Public Sub New(ByVal sysArgs As ISystemArguments, ByVal ytdData As DataTable, ByVal packrunId As Integer)
+        InitializeComponent()
+        mSysArgs = sysArgs
+        _ytdData = ytdData
+        _packrunIds = New List(Of Integer) From {packrunId}
+    End Sub
+
     Private Sub GroupHeader1_BeforePrint(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles GroupHeader1.BeforePrint
         Dim lGradeCode As String = ""
         Dim lPlantingCode As String = ""

@@ -35,7 +35,7 @@ Public Class ReportEmailer
         If bulkSend OrElse report.DataSource Is Nothing OrElse CType(report.DataSource, DataTable).Rows.Count <> 0 Then
             ' Only A4 and Letter are replaced. Other sizes are kept. The caller's report object is
             ' changed and stays changed.
-            If report.PaperKind = Drawing.Printing.PaperKind.A4 OrElse report.PaperKind = Drawing.Printing.PaperKind.Letter Then
+            If report.PaperKind = System.Drawing.Printing.PaperKind.A4 OrElse report.PaperKind = System.Drawing.Printing.PaperKind.Letter Then
                 ' use chosen default paper size
                 report.PaperKind = Registry.AppReg(_sysArgs).DefaultPaperKind
             End If
@@ -55,7 +55,7 @@ Public Class ReportEmailer
         Dim defaultPaperKind As PaperKind = Registry.AppReg(_sysArgs).DefaultPaperKind
 
         For Each rpt As XtraReport In reports
-            If rpt.PaperKind = Drawing.Printing.PaperKind.A4 OrElse rpt.PaperKind = Drawing.Printing.PaperKind.Letter Then
+            If rpt.PaperKind = System.Drawing.Printing.PaperKind.A4 OrElse rpt.PaperKind = System.Drawing.Printing.PaperKind.Letter Then
                 ' use chosen default paper size
                 rpt.PaperKind = defaultPaperKind
             End If

@@ -6,8 +6,6 @@ Imports Torvovia.Core
 Partial Public Class RicePassingNotice
     Inherits DevExpress.XtraReports.UI.XtraReport
 
-    Private WithEvents _sysArgs As Torvovia.Interfaces.ISystemArguments
-
     Private Sub ghAddress_BeforePrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles ghAddress.BeforePrint
         Dim blnPoEmpty = String.IsNullOrWhiteSpace(GetCurrentColumnValue("PONumber"))
         Dim blnCuPoEmpty = String.IsNullOrWhiteSpace(GetCurrentColumnValue("CustomOrderNumber"))

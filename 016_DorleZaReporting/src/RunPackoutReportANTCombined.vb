@@ -112,9 +112,9 @@ Public Class RunPackoutReportANTCombined
 
         Dim filterArguments As New DorleZa.BusinessObjects.vw_RunPackoutSummaryReport.FilterArguments()
         filterArguments.PackrunIds("=") = _packrunIds
-        ' Modes other than Regular and Final leave the packrun type filter unset.
+        ' Modes other than Original and Final leave the packrun type filter unset.
         Select Case reportMode
-            Case CombinedPackoutReportFactory.ReportMode.Regular
+            Case CombinedPackoutReportFactory.ReportMode.Original
                 filterArguments.PackrunTypeIds("=") = (New List(Of Integer)({1})).ToList()
 
             Case CombinedPackoutReportFactory.ReportMode.Final

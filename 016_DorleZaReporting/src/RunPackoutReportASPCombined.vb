@@ -113,8 +113,8 @@ Public Class RunPackoutReportASPCombined
         Dim filterArgs As New vw_RunPackoutSummaryReportASP.FilterArguments
         filterArgs.PackrunIds("=") = _packrunIds
         Select Case reportMode
-            Case CombinedPackoutReportFactory.ReportMode.Draft
-                ' Draft keeps packrun type 1 only. Final also keeps type 4.
+            Case CombinedPackoutReportFactory.ReportMode.Original
+                ' Original keeps packrun type 1 only. Final also keeps type 4.
                 filterArgs.PackrunTypeIds("=") = (From r As Integer In {1} Select CInt(r)).ToList
             Case CombinedPackoutReportFactory.ReportMode.Final
                 filterArgs.PackrunTypeIds("=") = (From r As Integer In {1, 4} Select CInt(r)).ToList
@@ -131,7 +131,7 @@ Public Class RunPackoutReportASPCombined
         Dim tippedWeight As Decimal
         Select Case reportMode
             Case CombinedPackoutReportFactory.ReportMode.Final
-                ' Final mode sums PackedWeight over non-regrade rows only. Draft uses one
+                ' Final mode sums PackedWeight over non-regrade rows only. Original uses one
                 ' TotalPackedWeight per packrun, rounded by CInt; for example, 1200.6 becomes
                 ' 1201.
                 tippedWeight = (From row In _packoutReportDt.AsEnumerable Where Not CBool(row("IsRegrade")) Select row.NzDec("PackedWeight")).Sum

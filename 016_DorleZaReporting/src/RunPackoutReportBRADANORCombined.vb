@@ -91,7 +91,7 @@ Partial Public Class RunPackoutReportBRADANORCombined
         f.PackrunIds("=") = _packrunIds
 
         Select Case combinedPackoutMode
-            Case CombinedPackoutReportFactory.ReportMode.Tipped
+            Case CombinedPackoutReportFactory.ReportMode.Original
                 f.PackrunTypeIds("=") = {CInt(Enumerators.PackrunTypeIndex.Packout)}.ToList
             Case CombinedPackoutReportFactory.ReportMode.Final
                 f.PackrunTypeIds("=") = {CInt(Enumerators.PackrunTypeIndex.Packout), CInt(Enumerators.PackrunTypeIndex.ReGrade)}.ToList

@@ -116,11 +116,11 @@ Public Class RunPackoutReportDalvaTroStandardCombined
 
         Dim filters As New vw_RunPackoutSummaryReport.FilterArguments
         filters.PackrunIds("=") = _packrunIds
-        ' Draft limits packrun types to 1, Final to 1 and 4, and any other mode applies no type
+        ' Original limits packrun types to 1, Final to 1 and 4, and any other mode applies no type
         ' filter.
         Select Case reportMode
 
-            Case CombinedPackoutReportFactory.ReportMode.Draft
+            Case CombinedPackoutReportFactory.ReportMode.Original
                 filters.PackrunTypeIds("=") = New List(Of Integer) From {1}
 
             Case CombinedPackoutReportFactory.ReportMode.Final

@@ -131,7 +131,7 @@ Partial Public Class RunPackoutReportEVRETO
             fonts.AddFontFile(String.Format("{0}\AvenirLTstd-Book.otf",
                                        path))
 
-            Font = New Drawing.Font(fonts.Families(0), 12, FontStyle.Regular)
+            Font = New System.Drawing.Font(fonts.Families(0), 12, FontStyle.Regular)
         Catch ex As Exception
 
         End Try

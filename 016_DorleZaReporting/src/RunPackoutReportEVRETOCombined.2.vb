@@ -98,16 +98,16 @@ Partial Public Class RunPackoutReportEVRETOCombined
 				' The same cells print for every group, so both branches set the colour to
 				' avoid carrying over the last group's setting.
 				If CType(GetCurrentColumnValue("IsWaste"), Boolean) = True Then
-					XrTableCell4.ForeColor = Drawing.Color.White
-					XrTableCell3.ForeColor = Drawing.Color.White
-					XrTableCell7.ForeColor = Drawing.Color.White
+					XrTableCell4.ForeColor = System.Drawing.Color.White
+					XrTableCell3.ForeColor = System.Drawing.Color.White
+					XrTableCell7.ForeColor = System.Drawing.Color.White
 					' Waste rows total packed weight and other rows total TCEs. Either sum
 					' spans the whole table, not just this grade.
 					XrTableCell8.Text = Format((From y In dataTable Where y("isWaste") = True Select CType(y("PackedWeight"), Decimal)).Sum, "#,0.00")
 				Else
-					XrTableCell4.ForeColor = Drawing.Color.Black
-					XrTableCell3.ForeColor = Drawing.Color.Black
-					XrTableCell7.ForeColor = Drawing.Color.Black
+					XrTableCell4.ForeColor = System.Drawing.Color.Black
+					XrTableCell3.ForeColor = System.Drawing.Color.Black
+					XrTableCell7.ForeColor = System.Drawing.Color.Black
 					XrTableCell8.Text = Format((From y In dataTable Where y("isWaste") = False Select CType(y("ProductTCEs"), Decimal)).Sum, "#,0.00")
 				End If
 
@@ -158,12 +158,12 @@ Partial Public Class RunPackoutReportEVRETOCombined
 		End If
 
 		If CType(GetCurrentColumnValue("IsWaste"), Boolean) Then
-			XrTableCell4.ForeColor = Drawing.Color.White
+			XrTableCell4.ForeColor = System.Drawing.Color.White
 			Dim matching = From r In DirectCast(Me.DataSource, DataTable) Where r("isWaste") = True
 			XrTableCell29.Text = Format((From y In matching Select CType(y("PackedWeight"), Decimal)).Sum, "#,0.00")
 		Else
-			XrTableCell2.ForeColor = Drawing.Color.Black
-			XrTableCell4.ForeColor = Drawing.Color.Black
+			XrTableCell2.ForeColor = System.Drawing.Color.Black
+			XrTableCell4.ForeColor = System.Drawing.Color.Black
 			Dim matching = From r In DirectCast(Me.DataSource, DataTable) Where r("isWaste") = False
 			XrTableCell29.Text = Format((From y In matching Select CType(y("ProductTCEs"), Decimal)).Sum, "#,0.00")
 		End If

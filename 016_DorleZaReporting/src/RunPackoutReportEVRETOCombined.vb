@@ -123,8 +123,8 @@ Partial Public Class RunPackoutReportEVRETOCombined
 
 
         Select Case combinedPackoutMode
-            ' Modes other than Preliminary and Final leave the packrun type filter unset.
-            Case CombinedPackoutReportFactory.ReportMode.Preliminary
+            ' Modes other than Original and Final leave the packrun type filter unset.
+            Case CombinedPackoutReportFactory.ReportMode.Original
                 ' Only show supplier produce
                 packoutFilterArgs.PackrunTypeIds("=") = {CInt(PackrunTypeIndex.SupplierProduce)}.ToList
 

@@ -91,7 +91,7 @@ Public Class RunPackoutReportEVRETONewCombined
         Dim filterArg As New vw_RunPackoutSummaryReport.FilterArguments()
         filterArg.PackrunIds("=") = _packrunIds
         Select Case reportMode
-            Case ReportMode.Draft
+            Case ReportMode.Original
                 filterArg.PackrunTypeIds("=") = New List(Of Integer) From {1}
             Case ReportMode.Final
                 filterArg.PackrunTypeIds("=") = New List(Of Integer) From {1, 4} 'Normal and Regrade
@@ -115,7 +115,7 @@ Public Class RunPackoutReportEVRETONewCombined
                 Select(Function(row As DataRow) row.NzDec("PackedWeight")).
                 Sum
         ElseIf _packoutReportDt.Rows.Count > 0 Then
-            ' In Draft mode, TotalPackedWeight is taken from the first row of each packrun. CInt
+            ' In Original mode, TotalPackedWeight is taken from the first row of each packrun. CInt
             ' rounds it to a whole number.
             totalTipped = _packoutReportDt.AsEnumerable.GroupBy(Function(x) x("PackrunId")).
                 Sum(Function(g) CInt(g.First()("TotalPackedWeight")))

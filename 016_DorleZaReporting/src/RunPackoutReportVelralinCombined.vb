@@ -61,7 +61,7 @@ Partial Public Class RunPackoutReportVelralinCombined
         packoutFilter.PackrunIds("=") = _packrunIds
 
         Select Case reportMode
-            Case CombinedPackoutReportFactory.ReportMode.Work_In_Progress
+            Case CombinedPackoutReportFactory.ReportMode.Original
                 packoutFilter.PackrunTypeIds("=") = New Integer() {1}.ToList
             Case CombinedPackoutReportFactory.ReportMode.Final
                 packoutFilter.PackrunTypeIds("=") = New Integer() {1, 4}.ToList

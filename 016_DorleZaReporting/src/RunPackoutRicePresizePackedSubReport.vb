@@ -26,7 +26,7 @@ Public Class RunPackoutRicePresizePackedSubReport
 
 #Region "Events"
 
-    Private Sub tblHeader_PrintOnPage(ByVal sender As Object, ByVal e As PrintOnPageEventArgs)
+    Private Sub tblHeader_PrintOnPage(ByVal sender As Object, ByVal e As PrintOnPageEventArgs) Handles tblHeader.PrintOnPage
         ' Don't print the header if it is the same as the header printed before, this is to handle page breaks
         Dim data As DataTable = DataSource
 

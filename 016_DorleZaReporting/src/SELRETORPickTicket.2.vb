@@ -6,7 +6,6 @@ Partial Public Class SELRETORPickTicket
 
     Friend WithEvents cellShipDate As DevExpress.XtraReports.UI.XRTableCell
     Friend WithEvents lblShipLn2 As DevExpress.XtraReports.UI.XRTableCell
-    Private WithEvents _sysArgs As Torvovia.Interfaces.ISystemArguments
 
     ''' <summary>
     ''' Ship-to lines come from the first DataSource row. Sold-to lines use the customer's first

@@ -19,7 +19,7 @@ Partial Public Class PrintingService
     ''' palletPacks is assigned only on success. addingPack chooses between moving packs onto
     ''' this pallet and removing them from it.
     ''' </summary>
-    Public Function ScanPacksToPallet(ByVal palletNumber As String, ByVal packNumbers() As String, ByRef allowMixedMaterial As Boolean, ByRef errMsg As String, ByRef palletPacks As DataTable, ByVal addingPack As Boolean, ByVal deviceName As String, ByVal suppressRepalletisationWarning As Boolean, ByRef failedRepalletisationValidation As Boolean) As Boolean
+    Public Function ScanPacksToPallet(ByVal palletNumber As String, ByVal packNumbers() As String, ByRef allowMixedMaterial As Boolean, ByRef errMsg As String, ByRef palletPacks As DataTable, ByVal addingPack As Boolean, ByVal deviceName As String, ByVal suppressRepalletisationWarning As Boolean, ByRef failedRepalletisationValidation As Boolean) As Boolean Implements IPrintingService.ScanPacksToPallet
         'This function deals with moving packs from existing pallets to the given pallet
 
         Try
@@ -140,7 +140,7 @@ Partial Public Class PrintingService
 
     End Function
 
-    Public Function ScanPackToPallet(ByVal palletNumber As String, ByVal packNumber As String, ByRef allowMixedMaterial As Boolean, ByRef errMsg As String, ByRef palletPacks As DataTable, ByVal addingPack As Boolean, ByVal deviceName As String, ByVal suppressRepalletisationWarning As Boolean, ByRef failedRepalletisationValidation As Boolean) As String
+    Public Function ScanPackToPallet(ByVal palletNumber As String, ByVal packNumber As String, ByRef allowMixedMaterial As Boolean, ByRef errMsg As String, ByRef palletPacks As DataTable, ByVal addingPack As Boolean, ByVal deviceName As String, ByVal suppressRepalletisationWarning As Boolean, ByRef failedRepalletisationValidation As Boolean) As String Implements IPrintingService.ScanPackToPallet
         ' The single pack is wrapped in a one-element array. The Boolean result converts to
         ' the string "True" or "False".
         Return ScanPacksToPallet(palletNumber, New String() {packNumber}, allowMixedMaterial, errMsg, palletPacks, addingPack, deviceName, suppressRepalletisationWarning, failedRepalletisationValidation)
@@ -151,7 +151,7 @@ Partial Public Class PrintingService
     ''' Returns "True" or "False" as text, with the message in errMsg on failure. Only pallets
     ''' recorded against this device name are listed.
     ''' </summary>
-    Public Function LoadLastProcessedPallets(ByRef errMsg As String, ByRef palletDt As DataTable, ByVal deviceName As String) As String
+    Public Function LoadLastProcessedPallets(ByRef errMsg As String, ByRef palletDt As DataTable, ByVal deviceName As String) As String Implements IPrintingService.LoadLastProcessedPallets
 
         Try
             Dim filters As New vw_LastProcessedPallets.FilterArguments
@@ -181,7 +181,7 @@ Partial Public Class PrintingService
     End Sub
 
 
-    Public Function LoadPalletTypes(ByRef defaultTypeId As Integer, ByVal fromBinFilling As Boolean, ByVal productId As Integer, ByVal supplierId As Integer) As DataTable
+    Public Function LoadPalletTypes(ByRef defaultTypeId As Integer, ByVal fromBinFilling As Boolean, ByVal productId As Integer, ByVal supplierId As Integer) As DataTable Implements IPrintingService.LoadPalletTypes
         Dim palletTypes As New DataTable
         Dim palletTypeFilters As New PalletType.FilterArguments
         ' Keeps records whose deleted date is now or later, so only rows not yet deleted at
@@ -210,13 +210,13 @@ Partial Public Class PrintingService
         Return palletTypes
     End Function
 
-    Public Function GetSupplierIdByPackrunId(ByVal packrunId As Integer) As Integer
+    Public Function GetSupplierIdByPackrunId(ByVal packrunId As Integer) As Integer Implements IPrintingService.GetSupplierIdByPackrunId
         Dim packRunObj As New Packrun(MainSysArgs)
 
         Return packRunObj.GetSupplierIdByPackrunId(MainSysArgs, packrunId)
     End Function
 
-    Public Function LoadProductPalletTypeQuantities(ByVal productId As Integer) As Dictionary(Of Integer, Integer)
+    Public Function LoadProductPalletTypeQuantities(ByVal productId As Integer) As Dictionary(Of Integer, Integer) Implements IPrintingService.LoadProductPalletTypeQuantities
         Dim dict As New Dictionary(Of Integer, Integer)
         Dim productToPalletTypeObj As New ProductToPalletType(MainSysArgs)
         Dim dt = productToPalletTypeObj.ListAsDataTableByProductId(productId, Date.Now)
@@ -229,7 +229,7 @@ Partial Public Class PrintingService
         Return dict
     End Function
 
-    Public Function LoadSuppliers() As DataTable
+    Public Function LoadSuppliers() As DataTable Implements IPrintingService.LoadSuppliers
         Dim dt As New DataTable
         Dim supplierFilters As New Supplier.FilterArguments
         supplierFilters.DeletedDate(">=") = Now
@@ -243,7 +243,7 @@ Partial Public Class PrintingService
         Return dt
     End Function
 
-    Public Function LoadCustomers() As DataTable
+    Public Function LoadCustomers() As DataTable Implements IPrintingService.LoadCustomers
         Dim dt As New DataTable
         Dim customerFilters As New Customer.FilterArguments
         customerFilters.DeletedDate(">=") = Now
@@ -256,7 +256,7 @@ Partial Public Class PrintingService
         Return dt
     End Function
 
-    Public Function LoadCustomerPaymentMethods() As DataTable
+    Public Function LoadCustomerPaymentMethods() As DataTable Implements IPrintingService.LoadCustomerPaymentMethods
         Dim dt As New DataTable
         Dim customerPaymentMethodFilters As New CustomerPaymentMethod.FilterArguments
         customerPaymentMethodFilters.DeletedDate(">=") = Now
@@ -269,7 +269,7 @@ Partial Public Class PrintingService
         Return dt
     End Function
 
-    Public Function LoadTransportCompanies() As DataTable
+    Public Function LoadTransportCompanies() As DataTable Implements IPrintingService.LoadTransportCompanies
         Dim dt As New DataTable
         Dim transportCompanyFilters As New TransportCompany.FilterArguments
         ' Unlike suppliers and customers, no -1 ID filter is applied here.
@@ -282,7 +282,7 @@ Partial Public Class PrintingService
         Return dt
     End Function
 
-    Public Function LoadIntendedRunTypes() As DataTable
+    Public Function LoadIntendedRunTypes() As DataTable Implements IPrintingService.LoadIntendedRunTypes
         Dim dt As New DataTable
         Dim transportCompanyFilters As New IntendedRunType.FilterArguments
         transportCompanyFilters.DeletedDate(">=") = Now
@@ -298,7 +298,7 @@ Partial Public Class PrintingService
 
 #Region "Inwards Receipts"
 
-    Public Function LoadInwardsReceipts() As DataTable
+    Public Function LoadInwardsReceipts() As DataTable Implements IPrintingService.LoadInwardsReceipts
         Dim dt As New DataTable
         ' The registry value is negated to make a start offset. With 7, the window runs from 7
         ' days ago to this time tomorrow, so receipts dated later today are included.
@@ -317,7 +317,7 @@ Partial Public Class PrintingService
     End Function
 
 
-    Public Function DeletePackagingMaterial(ByVal receiptId As Integer, ByVal packagingMaterialId As Integer) As String
+    Public Function DeletePackagingMaterial(ByVal receiptId As Integer, ByVal packagingMaterialId As Integer) As String Implements IPrintingService.DeletePackagingMaterial
 
         Try
             Dim packagingMaterialReceiptMaterials As New PackagingMaterialReceiptMaterial(MainSysArgs)
@@ -354,7 +354,7 @@ Partial Public Class PrintingService
 
 #Region "Inwards Pre Receipts"
 
-    Public Function FetchPackagingMaterialReceiptList(ByVal facilityId As Integer) As DataTable
+    Public Function FetchPackagingMaterialReceiptList(ByVal facilityId As Integer) As DataTable Implements IPrintingService.FetchPackagingMaterialReceiptList
         Dim ReceiptsData As New DataTable
         Dim daysBack As Integer = Registry.AppReg(MainSysArgs).DaysBackForReceiptsOnTablet * -1
 
@@ -376,7 +376,7 @@ Partial Public Class PrintingService
                                                  ByVal receiptedDate As DateTime,
                                                  ByVal poNumber As String,
                                                  ByVal comment As String,
-                                                 ByRef receiptData As DataTable) As String
+                                                 ByRef receiptData As DataTable) As String Implements IPrintingService.SavePackagingMaterialReceipt
 
         Dim packagingMaterialReceipt As New PackagingMaterialReceipt(MainSysArgs)
         With packagingMaterialReceipt
@@ -456,28 +456,28 @@ Partial Public Class PrintingService
         Return String.Empty
     End Function
 
-    Public Function LoadPackagingMaterialReceiptData(ByVal receiptId As Integer) As DataTable
+    Public Function LoadPackagingMaterialReceiptData(ByVal receiptId As Integer) As DataTable Implements IPrintingService.LoadPackagingMaterialReceiptData
         Dim packagingMaterialReceipt As New PackagingMaterialReceipt(MainSysArgs)
 
         Return packagingMaterialReceipt.GetPackagingMaterialReceiptData(receiptId)
     End Function
 
-    Public Function LoadPackagingMaterialSuppliers() As DataTable
+    Public Function LoadPackagingMaterialSuppliers() As DataTable Implements IPrintingService.LoadPackagingMaterialSuppliers
         Dim dt As DataTable
 
         Dim packagingMaterialSupplierObj As New PackagingMaterialSupplier(MainSysArgs)
         dt = packagingMaterialSupplierObj.FetchListForComboControlByDeletedDate(Now)
-        Torvovia.Core.Data.AddItemToDataTable(dt, 1)
+        Torvovia.Core.Data.AddItemToDataTable(dt, Torvovia.Interfaces.Constants.addItemIndex.selectAny)
 
         Return dt
     End Function
 
-    Public Function LoadPackagingMaterials() As DataTable
+    Public Function LoadPackagingMaterials() As DataTable Implements IPrintingService.LoadPackagingMaterials
         Dim dt As DataTable
 
         Dim packagingMaterialObj As New PackagingMaterial(MainSysArgs)
         dt = packagingMaterialObj.FetchListForComboControlByDeletedDate(Now)
-        Torvovia.Core.Data.AddItemToDataTable(dt, 1)
+        Torvovia.Core.Data.AddItemToDataTable(dt, Torvovia.Interfaces.Constants.addItemIndex.selectAny)
 
 
         Return dt
@@ -488,7 +488,7 @@ Partial Public Class PrintingService
 
 #Region "Inwards"
 
-    Public Function FetchInwardsReceiptList(ByVal destinationFacilityId As Integer, Optional receiptTypeId As Integer = DorleZaConstants.InwardsReceiptTypeIndex.Preprinted) As DataTable
+    Public Function FetchInwardsReceiptList(ByVal destinationFacilityId As Integer, Optional receiptTypeId As Integer = DorleZaConstants.InwardsReceiptTypeIndex.FromSupplier) As DataTable Implements IPrintingService.FetchInwardsReceiptList
         Dim ReceiptsData As New DataTable
         Dim daysBack As Integer = Registry.AppReg(MainSysArgs).DaysBackForReceiptsOnTablet * -1
 
@@ -507,7 +507,7 @@ Partial Public Class PrintingService
         Return receiptObj.FetchList(filters, orderBy)
     End Function
 
-    Public Function CreateNewOrder(ByRef orderId As Integer, ByVal customerId As Integer, ByVal despatchDate As Date, ByRef orderNumber As String, ByVal facilityId As Integer) As String
+    Public Function CreateNewOrder(ByRef orderId As Integer, ByVal customerId As Integer, ByVal despatchDate As Date, ByRef orderNumber As String, ByVal facilityId As Integer) As String Implements IPrintingService.CreateNewOrder
         ' The new ID and number come back through the ByRef orderId and orderNumber. Only the
         ' error text of the result is returned.
         Dim newOrderResult = Order.CreateNewSaleOrder(MainSysArgs, orderId, customerId, despatchDate, orderNumber, facilityId)
@@ -515,7 +515,7 @@ Partial Public Class PrintingService
         Return newOrderResult.ErrorMessage
     End Function
 
-    Public Function CreateNewReceipt(ByRef receiptId As Integer, ByVal supplierId As Integer, ByVal harvestDate As Date, ByRef receiptNumber As String, ByVal facilityId As Integer, ByVal truck As String, ByVal driver As String, ByVal externalLoadNumber As String, ByVal transportCompanyId As Integer, ByVal pickGangId As Integer, ByVal intendedRunTypeId As Integer, ByVal receiptDate As DateTime, ByVal populateLoadRefWithNum As Boolean) As String
+    Public Function CreateNewReceipt(ByRef receiptId As Integer, ByVal supplierId As Integer, ByVal harvestDate As Date, ByRef receiptNumber As String, ByVal facilityId As Integer, ByVal truck As String, ByVal driver As String, ByVal externalLoadNumber As String, ByVal transportCompanyId As Integer, ByVal pickGangId As Integer, ByVal intendedRunTypeId As Integer, ByVal receiptDate As DateTime, ByVal populateLoadRefWithNum As Boolean) As String Implements IPrintingService.CreateNewReceipt
         ' This returns the result's error text, unlike CreateNewTransferReceipt, which returns
         ' "True" or "False" and puts the message in errMsg.
         Dim newReceiptResult As IMethodResult = PreprintedBinReceiptDataProcessor.CreateNewReceipt(MainSysArgs, receiptId, supplierId, harvestDate, receiptNumber, facilityId, truck, driver, externalLoadNumber, transportCompanyId, pickGangId, intendedRunTypeId, receiptDate, populateLoadRefWithNum)
@@ -526,7 +526,7 @@ Partial Public Class PrintingService
     ''' Returns "True" or "False" as text. The new ID and number come back through receiptId and
     ''' receiptNumber.
     ''' </summary>
-    Public Function CreateNewTransferReceipt(ByRef errMsg As String, ByRef receiptId As Integer, ByVal sourceFacilityId As Integer, ByVal harvestDate As Date, ByRef receiptNumber As String, ByVal destinationFacilityId As Integer, ByVal transportCompanyId As Integer, ByVal intendedRunTypeId As Integer, Optional ByVal Truck As String = "", Optional ByVal Driver As String = "", Optional LoadNumber As String = "") As String
+    Public Function CreateNewTransferReceipt(ByRef errMsg As String, ByRef receiptId As Integer, ByVal sourceFacilityId As Integer, ByVal harvestDate As Date, ByRef receiptNumber As String, ByVal destinationFacilityId As Integer, ByVal transportCompanyId As Integer, ByVal intendedRunTypeId As Integer, Optional ByVal Truck As String = "", Optional ByVal Driver As String = "", Optional LoadNumber As String = "") As String Implements IPrintingService.CreateNewTransferReceipt
         Try
             'Load the data for that receipt from the devices DB
             Dim inwardsReceiptObj As New InwardsReceipt(MainSysArgs)
@@ -564,7 +564,7 @@ Partial Public Class PrintingService
     ''' Returns Nothing on failure with the message in errMsg. On success errMsg is left
     ''' untouched.
     ''' </summary>
-    Public Function LoadInwardsReceiptData(ByVal receiptId As Integer, ByRef errMsg As String) As DataTable
+    Public Function LoadInwardsReceiptData(ByVal receiptId As Integer, ByRef errMsg As String) As DataTable Implements IPrintingService.LoadInwardsReceiptData
         Dim dt As DataTable
         Try
 
@@ -580,7 +580,7 @@ Partial Public Class PrintingService
         End Try
     End Function
 
-    Public Function LoadInwardsReceiptOriginalData(ByVal receiptId As Integer) As DataTable
+    Public Function LoadInwardsReceiptOriginalData(ByVal receiptId As Integer) As DataTable Implements IPrintingService.LoadInwardsReceiptOriginalData
         Dim dt As New DataTable
 
         Dim inwardsReceiptObj As New InwardsReceipt(MainSysArgs)
@@ -592,7 +592,7 @@ Partial Public Class PrintingService
 #End Region
 
 #Region " Order Save "
-    Public Function LoadOrderData(ByVal orderId As Integer) As DataTable
+    Public Function LoadOrderData(ByVal orderId As Integer) As DataTable Implements IPrintingService.LoadOrderData
         Dim dt As New DataTable
         Dim _order As New Order(MainSysArgs)
 

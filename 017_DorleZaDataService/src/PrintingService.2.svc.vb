@@ -21,7 +21,7 @@ Partial Public Class PrintingService
                 ByRef requiresUnitQty As Boolean, _
                 ByRef unitQuantity As Decimal, _
                 ByRef requiresInwardsWeight As Boolean,
-                ByRef returnStructure As ReturnStructure) As String
+                ByRef returnStructure As ReturnStructure) As String Implements IPrintingService.CreateReceiptedBinUnitsHandHeld
 
         ' The outputs come back through the returnStructure fields: the error text, the returned
         ' data and the returned string. The returned string receives the product description.
@@ -439,7 +439,7 @@ Partial Public Class PrintingService
             End If
 
             ' Check pallet validity for the despatch
-            If palletBus.PalletStatusId = PalletStatu.Status.Despatched Then
+            If palletBus.PalletStatusId = PalletStatus.PalletStatusIndex.Despatched Then
                 Throw New Exception(String.Format("Unable to despatch pallet {0}: pallet is already despatched.", palletBus.PalletNumber))
             End If
             ' The status and facility checks come before the allocator is initialised, so a pallet

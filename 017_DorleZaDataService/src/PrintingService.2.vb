@@ -167,7 +167,7 @@ Partial Public Class PrintingService
 
     Public Function BulkDowngradeProduct(palletNumber As String) As String Implements IPrintingService.BulkDowngradeProduct
         Dim errMsg As String = String.Empty
-        If Not New BusinessObjects.ReworkRun(MainSysArgs).BulkDowngradeProduct(palletNumber, errMsg) Then
+        If Not New BusinessObjects.ReworkRun(MainSysArgs).BulkDowngradeProduct(palletNumber, errMsg, False) Then
             Throw New ApplicationException(errMsg)
         End If
         Return errMsg
@@ -416,7 +416,7 @@ Partial Public Class PrintingService
                 If .HasInwardsProduct Then
                     Throw New Exception("Cannot load a pallet that has inwards product")
                 End If
-                palletPacks = .GetPalletPacks(CInt(.ID))
+                palletPacks = .GetPalletPacks(CInt(.ID), False)
                 allowMixedMaterial = .AllowMixedMaterial
                 palletId = CInt(.ID)
                 FormatPackDataTable(palletPacks)

@@ -18,7 +18,7 @@ Partial Public Class PrintingService
     ''' appended per id, so duplicate ids give duplicate rows, and an id outside the five cases
     ''' still adds a row with both columns unset.
     ''' </summary>
-    Public Function GetPalletCardFormats(palletCardTypeIds As Integer(), ByRef defaultPalletCardFormatIds As DataTable) As DataTable
+    Public Function GetPalletCardFormats(palletCardTypeIds As Integer(), ByRef defaultPalletCardFormatIds As DataTable) As DataTable Implements IPrintingService.GetPalletCardFormats
         Dim args As New PalletCardFormat.FilterArguments
         ' Only formats whose DeletedDate is later than now are returned.
         args.DeletedDate(">") = Now
@@ -111,7 +111,7 @@ Partial Public Class PrintingService
     ''' Tables are filled by index below. The order of names here fixes indices 0 to 9, so adding or
     ''' moving a table means changing both lists.
     ''' </summary>
-    Public Function FetchMasterData(ByRef appSettingDt As DataTable) As DataSet Implements IFreshMobileContract.FetchMasterData
+    Public Function FetchMasterData(ByRef appSettingDt As DataTable) As DataSet Implements IPrintingService.FetchMasterData
         Dim ds As DataSet
         ds = New DataSet("FreshPackMultiDataSet")
         ds.Tables.AddRange(New DataTable() {New DataTable("Supplier"), New DataTable("Facility"), New DataTable("Picker"), New DataTable("PickRate"), New DataTable("TransportCompany"),
@@ -137,7 +137,7 @@ Partial Public Class PrintingService
     ''' of 2 values each, and zero rows give an empty list. It throws if the header cannot be
     ''' opened.
     ''' </summary>
-    Public Function FM_GetTransactionDetailsForEnquiry(palletId As Integer, transHeaderId As Integer) As System.Collections.Generic.List(Of MobileTransactionDetails) Implements IFreshMobileContract.FM_GetTransactionDetailsForEnquiry
+    Public Function FM_GetTransactionDetailsForEnquiry(palletId As Integer, transHeaderId As Integer) As System.Collections.Generic.List(Of MobileTransactionDetails) Implements IPrintingService.FM_GetTransactionDetailsForEnquiry
         Dim obj As New TransHeader(MainSysArgs)
         If obj.OpenRecord(transHeaderId).Result <> IMethodResult.MethodResultStatus.Successful Then
             Throw New ApplicationException("Failed to load transaction header")
@@ -165,7 +165,7 @@ Partial Public Class PrintingService
     ''' <summary>
     ''' This is the same column pivot as the pallet enquiry, keyed by PackID.
     ''' </summary>
-    Public Function FM_GetTransactionDetailsForPackEnquiry(packId As Integer, transHeaderId As Integer) As System.Collections.Generic.List(Of MobileTransactionDetails) Implements IFreshMobileContract.FM_GetTransactionDetailsForPackEnquiry
+    Public Function FM_GetTransactionDetailsForPackEnquiry(packId As Integer, transHeaderId As Integer) As System.Collections.Generic.List(Of MobileTransactionDetails) Implements IPrintingService.FM_GetTransactionDetailsForPackEnquiry
         Dim obj As New TransHeader(MainSysArgs)
         If obj.OpenRecord(transHeaderId).Result <> IMethodResult.MethodResultStatus.Successful Then
             Throw New ApplicationException("Failed to load transaction header")
@@ -190,7 +190,80 @@ Partial Public Class PrintingService
 
     End Function
 
-    Public Function FM_GetPackForEnquiry(packNumber As String) As MobilePackEnquiryModel Implements IFreshMobileContract.FM_GetPackForEnquiry
+    ''' <summary>
+    ''' The pallet enquiry for the mobile app: the pallet detail row that GetPalletDetail shows,
+    ''' its packs, outwards transaction headers and indicators. An empty pallet number returns
+    ''' Nothing, and a pallet that cannot be opened throws.
+    ''' </summary>
+    Public Function FM_GetPalletForEnquiry(palletNumber As String) As MobilePalletEnquiryModel Implements IPrintingService.FM_GetPalletForEnquiry
+        If palletNumber = "" Then
+            Return Nothing
+        End If
+
+        Dim pallet As New Pallet(MainSysArgs)
+        Dim openResult As IMethodResult = pallet.OpenRecordByPalletNumber(palletNumber)
+        If openResult.Result <> IMethodResult.MethodResultStatus.Success Then
+            Throw New ApplicationException(String.Format("Unable to open pallet record: {0}", openResult.ErrorMessage))
+        End If
+
+        Dim dr As DataRow = Pallet.GetPalletDetailDt(MainSysArgs, pallet).Rows(0)
+        Dim returnPalletEnquiryData As New MobilePalletEnquiryModel
+        With returnPalletEnquiryData
+            .Id = CInt(pallet.ID)
+            .PalletNumber = dr.NzStr(Pallet.DISPLAY_FIELDNAME)
+            .ProductCode = dr.NzStr("ProductCode")
+            .ProductDescription = dr.NzStr("ProductDescription")
+            .PalletType = dr.NzStr("PalletType")
+            .PalletStatus = dr.NzStr("PalletStatus")
+            .Location = dr.NzStr("Location")
+            .Facility = dr.NzStr("Facility")
+            .TippedPackrun = dr.NzStr("TippedPackrun")
+            .LastTruckLoad = dr.NzStr("LastTruckLoad")
+            .Holds = dr.NzStr("MarketHolds")
+            .MixedMaterial = CBool(dr("MixedMaterial"))
+            .InwardsProduct = CBool(dr("InwardsProduct"))
+
+            .Packs = New List(Of DalladexPack)
+            For Each packRow As DataRow In pallet.GetPalletPacks(CInt(pallet.ID), False).Rows
+                .Packs.Add(New DalladexPack With {
+                    .Id = packRow.NzInt("PackID"),
+                    .PackNumber = packRow.NzStr("PackNumber"),
+                    .ProductCode = packRow.NzStr("Product"),
+                    .Supplier = packRow.NzStr("SupplierModuleDescription"),
+                    .PackedOn = packRow.NzDate("PackedOnDate").Value,
+                    .BestBefore = packRow.NzDate("BestBeforeDate").Value,
+                    .Packrun = packRow.NzStr("PackrunCode"),
+                    .Block = packRow.NzStr("PlantingCode"),
+                    .Batch = packRow.NzStr("BatchCode")
+                })
+            Next
+
+            .Transactions = New List(Of DalladexTransactionHeader)
+            For Each transRow As DataRow In New TransHeader(MainSysArgs).GetTransHeaderListForOutwards(CInt(pallet.ID), "PalletID").Rows
+                .Transactions.Add(New DalladexTransactionHeader With {
+                    .Id = transRow.NzInt("TransHeaderID"),
+                    .PC = transRow.NzStr("ComputerName"),
+                    .Comment = transRow.NzStr("Description"),
+                    .TransactionDate = transRow.NzDate("TransactionDate").Value,
+                    .Version = transRow.NzStr("SoftwareVersion"),
+                    .Type = transRow.NzStr("TransTypeCode"),
+                    .User = transRow.NzStr("AppUserName")
+                })
+            Next
+
+            .Indicators = New List(Of DalladexPalletIndicator)
+            For Each indicatorRow As DataRow In New PalletToPalletIndicator(MainSysArgs).GetPalletIndicatorsForMobilePalletEnquiry(CInt(pallet.ID)).Rows
+                .Indicators.Add(New DalladexPalletIndicator With {
+                    .Id = indicatorRow.NzInt("PalletIndicatorId"),
+                    .IndicatorType = indicatorRow.NzStr("PalletIndicatorTypeDescription"),
+                    .PalletIndicator = indicatorRow.NzStr("PalletIndicatorDescription")
+                })
+            Next
+        End With
+
+        Return returnPalletEnquiryData
+    End Function
+    Public Function FM_GetPackForEnquiry(packNumber As String) As MobilePackEnquiryModel Implements IPrintingService.FM_GetPackForEnquiry
 
         Dim returnPackEnquiryData As New MobilePackEnquiryModel
         Dim errorMessage As String = String.Empty
@@ -345,7 +418,7 @@ WHERE Pack.PackNumber = @PackNumber"
     ''' object, or GetProperty returns Nothing and the read fails. The table always ends with
     ''' exactly one row.
     ''' </summary>
-    Public Sub LoadAppSettings(ByRef appSettingDt As DataTable) Implements IFreshMobileContract.LoadAppSettings
+    Public Sub LoadAppSettings(ByRef appSettingDt As DataTable)
         ' The row is created before Clear. It is still detached, so clearing does not affect it.
         Dim dr As DataRow = appSettingDt.NewRow()
         If appSettingDt.Rows.Count > 0 Then
@@ -365,7 +438,7 @@ WHERE Pack.PackNumber = @PackNumber"
     ''' newReceiptIds come back by reference.
     ''' </summary>
     Public Function ResyncNewReceipt(ByRef palletData As DataTable, receiptedDate As Date, facilityId As Integer, intendedRunTypeId As Integer, _
-                               packDt As DataTable, pickRateId As Integer, ByRef newReceiptIds As Integer()) As String Implements IFreshMobileContract.ResyncNewReceipt
+                               packDt As DataTable, pickRateId As Integer, ByRef newReceiptIds As Integer()) As String Implements IPrintingService.ResyncNewReceipt
         Return PreprintedBinReceiptDataProcessor.ResyncNewReceipt(MainSysArgs, palletData, receiptedDate, _
                                                          facilityId, intendedRunTypeId, packDt, pickRateId, newReceiptIds).ErrorMessage
     End Function
@@ -373,14 +446,14 @@ WHERE Pack.PackNumber = @PackNumber"
     ''' <summary>
     ''' Only the processor's ErrorMessage is returned. binsDt comes back by reference.
     ''' </summary>
-    Public Function ReprocessReceiptedBins(ByRef binsDt As DataTable, receiptNumber As String, palletTypeId As Integer, plantingId As Integer, productId As Integer, packDt As DataTable, pickRateId As Integer) As String Implements IFreshMobileContract.ReprocessReceiptedBins
+    Public Function ReprocessReceiptedBins(ByRef binsDt As DataTable, receiptNumber As String, palletTypeId As Integer, plantingId As Integer, productId As Integer, packDt As DataTable, pickRateId As Integer) As String Implements IPrintingService.ReprocessReceiptedBins
         Return PreprintedBinReceiptDataProcessor.ReprocessReceiptedBins(MainSysArgs, binsDt, receiptNumber, palletTypeId, plantingId, productId, packDt, pickRateId).ErrorMessage
     End Function
 
     ''' <summary>
     ''' Any exception is swallowed and Nothing is returned, so callers must handle Nothing.
     ''' </summary>
-    Public Function LoadSupplierHarvestEventData(supplierId As Integer) As DataTable Implements IFreshMobileContract.LoadSupplierHarvestEventData
+    Public Function LoadSupplierHarvestEventData(supplierId As Integer) As DataTable Implements IPrintingService.LoadSupplierHarvestEventData
         Dim dt As DataTable
         Try
             Dim fargs As New vw_SupplierHarvestEvents.FilterArguments()
@@ -397,16 +470,16 @@ WHERE Pack.PackNumber = @PackNumber"
     ''' list, meaning no change. An empty array forces a full copy, and bytes must not be Nothing
     ''' because its Length is read.
     ''' </summary>
-    Public Function LoadProductBySupplier(supplierId As Integer, bytes() As Byte) As Byte() Implements IFreshMobileContract.LoadProductBySupplier
+    Public Function LoadProductBySupplier(supplierId As Integer, bytes() As Byte) As Byte() Implements IPrintingService.LoadProductBySupplier
         Dim dtb As DataTable = New Product(MainSysArgs).ListAsDataTableBySupplier(supplierId)
         If bytes.Length > 0 Then
-            If Util.DataTablesEqual(dtb, Util.GetDataTableFromCompressedBytes(bytes)) Then
+            If DorleZa.BusinessObjects.Util.DataTablesEqual(dtb, DorleZa.BusinessObjects.Util.GetDataTableFromCompressedBytes(bytes)) Then
                 Return Nothing
             End If
         End If
-        Return Util.GetCompressedDataTableBytes(dtb)
+        Return DorleZa.BusinessObjects.Util.GetCompressedDataTableBytes(dtb)
     End Function
-    Public Function LoadProductDataTableBySupplier(supplierId As Integer) As DataTable Implements IFreshMobileContract.LoadProductDataTableBySupplier
+    Public Function LoadProductDataTableBySupplier(supplierId As Integer) As DataTable Implements IPrintingService.LoadProductDataTableBySupplier
         Dim dtb As DataTable = New Product(MainSysArgs).ListAsDataTableBySupplier(supplierId)
         Return dtb
     End Function
@@ -416,7 +489,7 @@ WHERE Pack.PackNumber = @PackNumber"
     ''' failure. Each step throws on failure, and steps already run here are not undone when a later
     ''' one fails.
     ''' </summary>
-    Public Function DeleteReceiptedBin(receiptId As Integer, palletNumber As String, ByRef returnData As DataTable, ByRef errMsg As String) As String Implements IFreshMobileContract.DeleteReceiptedBin
+    Public Function DeleteReceiptedBin(receiptId As Integer, palletNumber As String, ByRef returnData As DataTable, ByRef errMsg As String) As String Implements IPrintingService.DeleteReceiptedBin
         Try
             Dim palletObj As New Pallet(MainSysArgs)
             Dim receiptObj As New InwardsReceipt(MainSysArgs)
@@ -481,7 +554,7 @@ WHERE Pack.PackNumber = @PackNumber"
     ''' With supplierId 0 or less no filter is applied, so modules of every supplier are listed,
     ''' including deleted ones. The DeletedDate filter applies only when a supplier is given.
     ''' </summary>
-    Public Function GetSupplierModules(Optional supplierId As Integer = 0) As DataTable Implements IFreshMobileContract.GetSupplierModules
+    Public Function GetSupplierModules(Optional supplierId As Integer = 0) As DataTable Implements IPrintingService.GetSupplierModules
         Dim args As New SupplierModule.FilterArguments
         If supplierId > 0 Then
             args.SupplierId("=") = supplierId

@@ -19,7 +19,7 @@ Partial Public Class PrintingService
 
 #Region " Planting "
 
-    Public Function GetPlantings(Optional supplierModuleId As Integer = 0) As DataTable
+    Public Function GetPlantings(Optional supplierModuleId As Integer = 0) As DataTable Implements IPrintingService.GetPlantings
         Dim args As New Planting.FilterArguments
         If supplierModuleId > 0 Then
             args.SupplierModuleId() = supplierModuleId
@@ -43,7 +43,7 @@ Partial Public Class PrintingService
 
 #Region " Product "
 
-    Public Function GetProducts(ByVal inwardsProduct As Boolean, Optional plantingId As Integer = 0) As DataTable
+    Public Function GetProducts(ByVal inwardsProduct As Boolean, Optional plantingId As Integer = 0) As DataTable Implements IPrintingService.GetProducts
         Dim args As New Product.FilterArguments
 
         args.InwardsProduct() = inwardsProduct
@@ -61,7 +61,7 @@ Partial Public Class PrintingService
 
 #Region " Pallet Card Format "
 
-    Public Function GetPalletCards() As DataTable
+    Public Function GetPalletCards() As DataTable Implements IPrintingService.GetPalletCards
         Dim args As New PalletCardFormat.FilterArguments
         ' Formats with PalletCardTypeId -1 are left out.
         args.SetFilter("PalletCardFormat", "PalletCardTypeId", DbType.Int32, -1, "<>")
@@ -75,7 +75,7 @@ Partial Public Class PrintingService
 
 #Region " Pack Label "
 
-    Public Function GetPackLabels() As DataTable
+    Public Function GetPackLabels() As DataTable Implements IPrintingService.GetPackLabels
         Dim lt As New LabelType(MainSysArgs)
         Dim dt As DataTable = lt.ListAsDataTable()
         Return dt
@@ -85,7 +85,7 @@ Partial Public Class PrintingService
 
 #Region " Pallet Type "
 
-    Public Function GetProductToPalletType(productId As Integer, palletTypeId As Integer) As DataTable
+    Public Function GetProductToPalletType(productId As Integer, palletTypeId As Integer) As DataTable Implements IPrintingService.GetProductToPalletType
         Dim args As New ProductToPalletType.FilterArguments
         args.ProductId() = productId
         args.PalletTypeId() = palletTypeId
@@ -96,7 +96,7 @@ Partial Public Class PrintingService
     End Function
 
 
-    Public Function GetProductToPalletTypeByPalletNumber(palletNumber As String) As DataTable
+    Public Function GetProductToPalletTypeByPalletNumber(palletNumber As String) As DataTable Implements IPrintingService.GetProductToPalletTypeByPalletNumber
         Dim method As Torvovia.Interfaces.IMethodResult
         'A pallet number has been entered. 
         'Get the details for the pallet. 
@@ -125,7 +125,7 @@ Partial Public Class PrintingService
 
 #Region " Pallet "
 
-    Public Function GetPalletDetail(palletNumber As String) As DataSet
+    Public Function GetPalletDetail(palletNumber As String) As DataSet Implements IPrintingService.GetPalletDetail
         Dim ds As New DataSet
         Dim pallet As New Pallet(MainSysArgs)
         Dim method As Torvovia.Interfaces.IMethodResult
@@ -227,7 +227,7 @@ Partial Public Class PrintingService
 #Region " Pack "
 
 
-    Public Function GetPackDetail(packNumber As String, ByRef allowFieldQualityUpdate As Boolean) As DataTable
+    Public Function GetPackDetail(packNumber As String, ByRef allowFieldQualityUpdate As Boolean) As DataTable Implements IPrintingService.GetPackDetail
         Dim pack As New Pack(MainSysArgs)
 
         Dim method As Torvovia.Interfaces.IMethodResult
@@ -252,7 +252,7 @@ Partial Public Class PrintingService
 
 
     Public Function GetPackDetailReasons(packNumber As String,
-    ByRef inwardsProduct As Boolean, ByRef supplierEnabled As Boolean, ByRef instore As Boolean) As DataTable
+    ByRef inwardsProduct As Boolean, ByRef supplierEnabled As Boolean, ByRef instore As Boolean) As DataTable Implements IPrintingService.GetPackDetailReasons
         Dim pack As New Pack(MainSysArgs)
 
         Dim method As Torvovia.Interfaces.IMethodResult
@@ -280,7 +280,7 @@ Partial Public Class PrintingService
         Return dt
     End Function
 
-    Public Function GetPalletTypeIdByPackNumber(packNumber As String) As Integer
+    Public Function GetPalletTypeIdByPackNumber(packNumber As String) As Integer Implements IPrintingService.GetPalletTypeIdByPackNumber
         Dim pallet As Pallet
         pallet = GetPalletByPackNumber(packNumber)
         Return pallet.PalletTypeId
@@ -305,6 +305,23 @@ Partial Public Class PrintingService
 
     End Function
 
+    ''' <summary>
+    ''' The sub packs (product code, description and quantity) that make up a pack.
+    ''' </summary>
+    Public Function GetSubPackDetails(packNumber As String) As DataTable Implements IPrintingService.GetSubPackDetails
+        Dim pack As New Pack(MainSysArgs)
+        Dim res As Torvovia.Interfaces.IMethodResult = pack.OpenRecordByPackNumber(packNumber)
+        If res.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
+            Throw New ApplicationException(String.Format("Unable to open pack record: {0}", res.ErrorMessage))
+        End If
+
+        Dim fa As New vw_PackEnquirySubPacks.FilterArguments
+        fa.PackId("=") = CInt(pack.ID)
+        Dim dt As DataTable = New vw_PackEnquirySubPacks(MainSysArgs, Nothing).ListAsDataTable(fa)
+        dt.TableName = "SubPacks"
+        Return dt
+    End Function
+
 
 #End Region
 
@@ -323,7 +340,7 @@ Partial Public Class PrintingService
                            customerGroupId As Integer, deviceUserId As Integer,
                            ByRef errMsg As String,
                            pickRateId As Integer, ByRef palletId As Integer, skipQuantityValidation As Boolean, ByRef receiptedPallets As DataTable,
-                           deviceName As String) As Boolean
+                           deviceName As String) As Boolean Implements IPrintingService.CreateProduct
 
         Try
             Using cn As DbConnection = MainSysArgs.Db.CreateConnection
@@ -454,7 +471,7 @@ Partial Public Class PrintingService
 
     End Function
 
-    Public Function GetDefaultInwardsGoodsSetting() As Boolean
+    Public Function GetDefaultInwardsGoodsSetting() As Boolean Implements IPrintingService.GetDefaultInwardsGoodsSetting
         Return Registry.AppReg(MainSysArgs).DefaultInwardsGoods
     End Function
 
@@ -463,7 +480,7 @@ Partial Public Class PrintingService
     ''' </summary>
     Public Function ReceiptTransferPallet(inwardsReceiptId As Integer, palletNumber As String, validateRequiresInwardsWeight As Boolean,
                                    palletWeight As Decimal, ByRef requiresInwardsWeight As Boolean,
-                                   ByRef unitQuantity As Integer, ByRef errMsg As String, deviceName As String) As String
+                                   ByRef unitQuantity As Integer, ByRef errMsg As String, deviceName As String) As String Implements IPrintingService.ReceiptTransferPallet
         Dim transferStatus As String
         Try
             Using cn As DbConnection = MainSysArgs.Db.CreateConnection
@@ -534,7 +551,7 @@ Partial Public Class PrintingService
                     If requiresInwardsWeight AndAlso (palletWeight > 0) Then
                         'This will happen when inwards receipt updates the pallet weight.
                         'Update the pallet weight if required.
-                        method = pallet.UpdateWeight(palletNumber, palletWeight, Nothing, trans)
+                        method = pallet.UpdateWeight(palletNumber, palletWeight, Nothing, trans, False)
                         If Not method.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
                             Throw New Exception(method.ErrorMessage)
                         End If

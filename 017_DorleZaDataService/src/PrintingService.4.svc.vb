@@ -71,7 +71,7 @@ Partial Public Class PrintingService
     End Function
 
 #Region "EnableAllocatedPalletStatus"
-    Public Function GetUseAllocatedPalletStatusSetting() As String
+    Public Function GetUseAllocatedPalletStatusSetting() As String Implements IPrintingService.GetUseAllocatedPalletStatusSetting
         Return Registry.AppReg(MainSysArgs).UseAllocatedPalletStatus.ToString
     End Function
 #End Region
@@ -81,7 +81,7 @@ Partial Public Class PrintingService
     ''' Returns an empty string on success, otherwise the error text. Failures are thrown and
     ''' caught so that every path ends in one of these two results.
     ''' </summary>
-    Public Function SetDespatchLoadingComplete(despatchId As Integer, complete As Boolean) As String
+    Public Function SetDespatchLoadingComplete(despatchId As Integer, complete As Boolean) As String Implements IPrintingService.SetDespatchLoadingComplete
         Try
             Dim d As New Despatch(Me.MainSysArgs)
 
@@ -121,7 +121,7 @@ Partial Public Class PrintingService
 
 
 #Region "Temperatures"
-    Public Function CreatePalletTemperatures(palletNumber As String, palletData As DataTable) As String
+    Public Function CreatePalletTemperatures(palletNumber As String, palletData As DataTable) As String Implements IPrintingService.CreatePalletTemperatures
         Try
             Dim p As New Pallet(Me.MainSysArgs)
 
@@ -145,7 +145,7 @@ Partial Public Class PrintingService
     End Function
 
 
-    Public Function EnableTemperatures() As Boolean
+    Public Function EnableTemperatures() As Boolean Implements IPrintingService.EnableTemperatures
         Return Registry.AppReg(Me.MainSysArgs, Nothing).EnableTemperatures
 
     End Function
@@ -154,7 +154,7 @@ Partial Public Class PrintingService
     ''' <summary>
     ''' This is the server's local time from Now, not UTC.
     ''' </summary>
-    Public Function GetServerDateTime() As DateTime
+    Public Function GetServerDateTime() As DateTime Implements IPrintingService.GetServerDateTime
         Return Now
     End Function
 
@@ -162,7 +162,7 @@ Partial Public Class PrintingService
     ''' Returns Nothing when temperatures are disabled. It throws, rather than returning a
     ''' message, when the pallet cannot be opened or its pallet type has no temperature set.
     ''' </summary>
-    Public Function GetPalletTemperatureDt(palletNumber As String) As DataTable
+    Public Function GetPalletTemperatureDt(palletNumber As String) As DataTable Implements IPrintingService.GetPalletTemperatureDt
         If Not Registry.AppReg(Me.MainSysArgs).EnableTemperatures Then
             Return Nothing
         End If
@@ -189,7 +189,7 @@ Partial Public Class PrintingService
     ''' Same as GetPalletTemperatureDt without the temperature-set check, so it returns data for
     ''' pallet types that have no set.
     ''' </summary>
-    Public Function GetPalletTemperatureDtNoTempValidation(palletNumber As String) As DataTable
+    Public Function GetPalletTemperatureDtNoTempValidation(palletNumber As String) As DataTable Implements IPrintingService.GetPalletTemperatureDtNoTempValidation
         If Not Registry.AppReg(Me.MainSysArgs).EnableTemperatures Then
             Return Nothing
         End If
@@ -207,7 +207,7 @@ Partial Public Class PrintingService
         Return pt.FetchPalletTemperatureData(palletNumber)
     End Function
 
-    Public Function GetPalletTemperatureDtForHarvestEvent(binNumber As String) As DataTable
+    Public Function GetPalletTemperatureDtForHarvestEvent(binNumber As String) As DataTable Implements IPrintingService.GetPalletTemperatureDtForHarvestEvent
         If Not Registry.AppReg(Me.MainSysArgs).EnableTemperatures Then
             Return Nothing
         End If
@@ -221,11 +221,11 @@ Partial Public Class PrintingService
 
 #Region "Field Pack Quality"
 
-    Public Function EnableFieldPackQuality() As String
+    Public Function EnableFieldPackQuality() As String Implements IPrintingService.EnableFieldPackQuality
         Return Registry.AppReg(Me.MainSysArgs, Nothing).EnableFieldPackQuality.ToString
     End Function
 
-    Public Function GetFieldPackQuality(ByRef defaultFieldPackQualityId As Integer) As DataTable
+    Public Function GetFieldPackQuality(ByRef defaultFieldPackQualityId As Integer) As DataTable Implements IPrintingService.GetFieldPackQuality
         Dim r As Registry = Registry.AppReg(Me.MainSysArgs)
         defaultFieldPackQualityId = r.DefaultFieldPackQualityId
         Dim fa As New FieldPackQuality.FilterArguments
@@ -239,7 +239,7 @@ Partial Public Class PrintingService
         Return fpq.FetchListForComboControl(fa)
     End Function
 
-    Public Function UpdateFieldPackQuality(packNumber As String, fieldPackQualityId As Integer) As String
+    Public Function UpdateFieldPackQuality(packNumber As String, fieldPackQualityId As Integer) As String Implements IPrintingService.UpdateFieldPackQuality
 
         Try
             Dim p As New Pack(Me.MainSysArgs)
@@ -278,7 +278,7 @@ Partial Public Class PrintingService
     ''' opened before the flag is tested, and the Boolean result is returned as "True" or
     ''' "False".
     ''' </summary>
-    Public Function UsePickRate(receiptId As Integer) As String
+    Public Function UsePickRate(receiptId As Integer) As String Implements IPrintingService.UsePickRate
 
         Dim s As New Supplier
         Dim supplierId As Integer = GetSupplierIdByReceiptId(receiptId)
@@ -287,18 +287,18 @@ Partial Public Class PrintingService
         Return Registry.AppReg(MainSysArgs).UsePickRate AndAlso s.RequiresPickRate
     End Function
 
-    Public Function UsePackagingTagsForPalletisation() As Boolean
+    Public Function UsePackagingTagsForPalletisation() As Boolean Implements IPrintingService.UsePackagingTagsForPalletisation
         Return Registry.AppReg(MainSysArgs).UsePackagingTagsForPalletisation
     End Function
 
 
-    Public Function GetSupplierIdByReceiptId(receiptId As Integer) As Integer
+    Public Function GetSupplierIdByReceiptId(receiptId As Integer) As Integer Implements IPrintingService.GetSupplierIdByReceiptId
         Dim li As New InwardsReceipt
         li.OpenRecord(receiptId)
         Return li.SupplierId
     End Function
 
-    Public Function GetPickRateDatatable() As DataTable
+    Public Function GetPickRateDatatable() As DataTable Implements IPrintingService.GetPickRateDatatable
         Dim fa As New PickRate.FilterArguments
         fa.DeletedDate(">") = Now
         fa.Id(">") = 0
@@ -311,7 +311,7 @@ Partial Public Class PrintingService
         Return dt
     End Function
 
-    Public Function GetDefaultPickRate() As Integer
+    Public Function GetDefaultPickRate() As Integer Implements IPrintingService.GetDefaultPickRate
         Return Registry.AppReg(MainSysArgs).DefaultPickRateId
     End Function
 
@@ -319,7 +319,7 @@ Partial Public Class PrintingService
 
 #Region "Pickers"
 
-    Public Function GetPickers() As DataTable
+    Public Function GetPickers() As DataTable Implements IPrintingService.GetPickers
         Dim fa As New Picker.FilterArguments
         fa.DeletedDate(">") = Now
         fa.Id(">") = 0
@@ -336,14 +336,14 @@ Partial Public Class PrintingService
 
 #Region "Pallet Types"
 
-    Public Function GetPalletTypesDatatable() As DataTable
+    Public Function GetPalletTypesDatatable() As DataTable Implements IPrintingService.GetPalletTypesDatatable
         Return GetPalletTypesDatatableIncludingNa(False)
     End Function
 
     ''' <summary>
     ''' When includeNa is True, rows with an id of zero or below are kept as well.
     ''' </summary>
-    Public Function GetPalletTypesDatatableIncludingNa(includeNa As Boolean) As DataTable
+    Public Function GetPalletTypesDatatableIncludingNa(includeNa As Boolean) As DataTable Implements IPrintingService.GetPalletTypesDatatableIncludingNa
 
         Dim fa As New PalletType.FilterArguments
         fa.DeletedDate(">") = Now
@@ -358,7 +358,7 @@ Partial Public Class PrintingService
         Return dt
     End Function
 
-    Public Function EnablePalletTypeChange() As Boolean
+    Public Function EnablePalletTypeChange() As Boolean Implements IPrintingService.EnablePalletTypeChange
         Return Registry.AppReg(Me.MainSysArgs).EnablePalletTypeChange
     End Function
 
@@ -396,14 +396,14 @@ Partial Public Class PrintingService
 
     End Function
 
-    Public Function SyncReceiptsToDevice(receiptIds() As Integer) As DataTable
+    Public Function SyncReceiptsToDevice(receiptIds() As Integer) As DataTable Implements IPrintingService.SyncReceiptsToDevice
 
         Dim r As New InwardsReceipt(Me.MainSysArgs)
         Return r.FetchReceiptSynedBins(receiptIds.ToList)
     End Function
 
 
-    Public Function HasPurchaseOrder(receiptId As Integer) As Boolean
+    Public Function HasPurchaseOrder(receiptId As Integer) As Boolean Implements IPrintingService.HasPurchaseOrder
         Dim ir As New InwardsReceipt(MainSysArgs)
         Return ir.HasPurchaseOrder(receiptId)
     End Function
@@ -421,7 +421,7 @@ Partial Public Class PrintingService
     ''' fill. New DataColumns default to String. A repeated name, compared case-insensitively,
     ''' throws DuplicateNameException from Columns.Add.
     ''' </summary>
-    Public Function GetLiveAppSettings(settingNames() As String) As System.Data.DataTable Implements ServiceContracts.IFreshMobileContract.GetLiveAppSettings
+    Public Function GetLiveAppSettings(settingNames() As String) As System.Data.DataTable Implements IPrintingService.GetLiveAppSettings
 
         Dim settingDt As New DataTable
 
@@ -443,7 +443,7 @@ Partial Public Class PrintingService
 
 #Region "Pallet Weights"
 
-    Public Function ValidatePalletWeightScan(palletNumber As String) As String
+    Public Function ValidatePalletWeightScan(palletNumber As String) As String Implements IPrintingService.ValidatePalletWeightScan
         Try
             Dim p As New Pallet(MainSysArgs)
             Dim mr As IMethodResult
@@ -471,7 +471,7 @@ Partial Public Class PrintingService
         End Try
     End Function
 
-    Public Function UpdatePalletWeight(palletNumber As String, palletWeight As Decimal, ByRef palletData As DataTable) As String
+    Public Function UpdatePalletWeight(palletNumber As String, palletWeight As Decimal, ByRef palletData As DataTable) As String Implements IPrintingService.UpdatePalletWeight
 
         Try
             Dim p As New Pallet(MainSysArgs)
@@ -496,14 +496,14 @@ Partial Public Class PrintingService
 
 #Region "Load Pallets"
 
-    Public Function FlexibleTruckLoading() As Boolean
+    Public Function FlexibleTruckLoading() As Boolean Implements IPrintingService.FlexibleTruckLoading
         Return Registry.AppReg(MainSysArgs).FlexibleTruckLoading
     End Function
 
     ''' <summary>
     ''' Returns Nothing, not an empty table, when no picking-list row has this pallet number.
     ''' </summary>
-    Public Function GetNewTruckLoadPalletTable(barCode As String) As DataTable
+    Public Function GetNewTruckLoadPalletTable(barCode As String) As DataTable Implements IPrintingService.GetNewTruckLoadPalletTable
         Dim vts As New vw_TruckLoadPickingList(Me.MainSysArgs, Nothing)
 
         Dim dt As DataTable
@@ -524,10 +524,10 @@ Partial Public Class PrintingService
 #End Region
 
 #Region "Pick Gangs"
-    Public Function UsePickGangs() As String
+    Public Function UsePickGangs() As String Implements IPrintingService.UsePickGangs
         Return Registry.AppReg(MainSysArgs).UsePickGangs.ToString
     End Function
-    Public Function LoadPickGangs() As DataTable
+    Public Function LoadPickGangs() As DataTable Implements IPrintingService.LoadPickGangs
         Dim dt As New DataTable
         Dim fa As New PickGang.FilterArguments
         ' There is no id filter here, unlike the other lists, so rows with an id of zero or
@@ -598,7 +598,7 @@ Partial Public Class PrintingService
 
 #End Region
 
-    Public Function FetchPickerStats(groupIds As String) As DataTable Implements ServiceContracts.IFreshMobileContract.FetchPickerStats
+    Public Function FetchPickerStats(groupIds As String) As DataTable Implements IPrintingService.FetchPickerStats
         Dim fa As New vw_PickerStats.FilterArguments
         fa.ReceiptedDateRangeSet(Now, Now)
 
@@ -619,7 +619,7 @@ Partial Public Class PrintingService
     ''' Tables are merged by index, so the four Add calls must stay in the same order as the
     ''' Merge calls below. Merging into an empty table adds the source columns.
     ''' </summary>
-    Public Function FetchMarketStoreData(facilityid As Integer) As DataSet Implements ServiceContracts.IFreshMobileContract.FetchMarketStoreData
+    Public Function FetchMarketStoreData(facilityid As Integer) As DataSet Implements IPrintingService.FetchMarketStoreData
         Dim ds As DataSet
         ds = New DataSet()
         ds.Tables.Add("MarketStoreSupplierData")
@@ -634,7 +634,7 @@ Partial Public Class PrintingService
 
         Return ds
     End Function
-    Public Function CreateReocurringPackrun(errMsg As String, facilityid As Integer) As String Implements ServiceContracts.IFreshMobileContract.CreateReocurringPackrun
+    Public Function CreateReocurringPackrun(errMsg As String, facilityid As Integer) As String Implements IPrintingService.CreateReocurringPackrun
         Dim mr As IMethodResult
         ' When reoccurring packruns are disabled the result is an empty string, the same as
         ' success.
@@ -658,7 +658,7 @@ Partial Public Class PrintingService
     ''' False only when the order cannot be opened, and in that case the table is left
     ''' unchanged.
     ''' </summary>
-    Private Function GetProductOrderLineData(ByVal trans As Data.Common.DbTransaction, ByRef productToInvoice As DataTable, orderid As Integer) As Boolean
+    Private Function GetProductOrderLineData(ByVal trans As DbTransaction, ByRef productToInvoice As DataTable, orderid As Integer) As Boolean
         Dim orderLineFa As New OrderLine.FilterArguments
         With New Order(Me.MainSysArgs)
 
@@ -716,7 +716,41 @@ Partial Public Class PrintingService
         Return True
     End Function
 
-    Public Function PrintOrderTaxInvoice(orderId As Integer, invoicePrinterId As Integer, pickListPrinterId As Integer, taxInvoiceId As Integer, ByRef errMsg As String) As Boolean
+    ''' <summary>
+    ''' Invoices the order's despatch from the tablet's product lines (UnitQuantity and Price
+    ''' columns) in one transaction, after matching each line to its order line and batch. A
+    ''' failure rolls everything back and is raised to the caller with its message.
+    ''' </summary>
+    Public Function FinaliseOrder(orderId As Integer, productToInvoice As DataTable) As Boolean Implements IPrintingService.FinaliseOrder
+        Dim mr As IMethodResult = Torvovia.Core.Util.WrapActionInTransaction(MainSysArgs,
+            Function(tran As DbTransaction) As IMethodResult
+                Dim errMsg As String = String.Empty
+                If Not GetProductOrderLineData(tran, productToInvoice, orderId) Then
+                    Return New MethodResult(IMethodResult.MethodResultStatus.RecordNotFound, "Unable to open the order.")
+                End If
+
+                Dim orderDespatch As New Despatch(MainSysArgs, tran)
+                Dim despatchFilter As New Despatch.FilterArguments()
+                despatchFilter.OrderId("=") = orderId
+                Dim openResult As IMethodResult = orderDespatch.OpenRecordByFilterArguments(despatchFilter)
+                If openResult.Result <> IMethodResult.MethodResultStatus.Success Then
+                    Return openResult
+                End If
+
+                If Not New Invoices.SalesInvoiceCreator(MainSysArgs, tran).InvoiceDespatch(errMsg, CInt(orderDespatch.ID), productToInvoice, Nothing, Nothing, FromTabletOrder:=True) Then
+                    Return New MethodResult(IMethodResult.MethodResultStatus.ValidationFailed, errMsg)
+                End If
+
+                Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+            End Function, cacheObjectEvents:=True)
+
+        If mr.Result <> IMethodResult.MethodResultStatus.Success Then
+            Throw New ApplicationException(mr.ErrorMessage)
+        End If
+
+        Return True
+    End Function
+    Public Function PrintOrderTaxInvoice(orderId As Integer, invoicePrinterId As Integer, pickListPrinterId As Integer, taxInvoiceId As Integer, ByRef errMsg As String) As Boolean Implements IPrintingService.PrintOrderTaxInvoice
         Return DorleZa.Reporting.ReportHelper.PrintTaxInvoiceForOrder(Me.MainSysArgs, orderId, invoicePrinterId, pickListPrinterId, taxInvoiceId, errMsg)
     End Function
 #End Region

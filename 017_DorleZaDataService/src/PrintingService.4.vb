@@ -12,12 +12,15 @@ Partial Public Class PrintingService
     Implements IPrintingService
     Implements ServiceContracts.IFreshMobileContract
 
+    ' The PalletId that a receipted product row carries while it has no pallet yet.
+    Private Const PALLET_NOT_CREATED_VALUE As String = "-1"
+
 #Region "        Login"
     ''' <summary>
     ''' Members of the initializer are assigned in order. Login runs before AppUserId is read,
     ''' so the id reflects this login attempt.
     ''' </summary>
-    Public Function LoginToFreshPackRequest(szUser As String, szPassword As String, szErrorMessage As String, nAppUserId As Integer, szFullUserName As String) As MobileLoginModel Implements ServiceContracts.IFreshMobileContract.LoginToFreshPackRequest
+    Public Function LoginToFreshPackRequest(szUser As String, szPassword As String, szErrorMessage As String, nAppUserId As Integer, szFullUserName As String) As MobileLoginModel Implements IPrintingService.LoginToFreshPackRequest
 
         Return New MobileLoginModel() With {
                .UserName = szUser,
@@ -204,7 +207,7 @@ Partial Public Class PrintingService
                                                        row.NzInt("ProductId"), row.NzDate("PackDate").Value,
                                                        facilityId, row.NzInt("UnitQuantity"), 0, row.NzInt("UnitQuantity"),
                                                        False, False, -1, -1, -1, Me.MainSysArgs.AppUserId, errorMessage,
-                                                       -1, palletId, True, productTable)
+                                                       -1, palletId, True, productTable, String.Empty)
 
                 'Update the datarow (PalletId)
                 If created Then
@@ -257,7 +260,7 @@ Partial Public Class PrintingService
                     Throw New Exception("Pallet does not belong to this receipt")
                 End If
 
-                Dim recordCount As Integer = pallet.Packs.Count(Function(p) p.ProductId = selectedProductId)
+                Dim recordCount As Integer = pallet.Packs.Where(Function(p) p.ProductId = selectedProductId).Count()
 
                 ' The count already matches, so nothing is written and Commit is never
                 ' reached.
@@ -459,6 +462,85 @@ Partial Public Class PrintingService
         End Try
     End Function
 
+    ''' <summary>
+    ''' Tips the next bin allocated to the packrun with the weight read from the scale. Returns an
+    ''' empty string on success and the message on failure.
+    ''' </summary>
+    Public Function TipBinFromScale(binWeight As Decimal, packrunId As Integer) As String Implements IPrintingService.TipBinFromScale
+        Try
+            Dim palletNumber As String = New Packrun(MainSysArgs).GetNextAllocatedBinForTipping(packrunId)
+            If palletNumber = String.Empty Then
+                Return "No bin allocated to this packrun is waiting to be tipped."
+            End If
+
+            Return TipBin(palletNumber, packrunId, binWeight, False, String.Empty)
+        Catch ex As Exception
+            Return ex.Message
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Tips part of a bin by weight. The weight to tip is split onto a new bin in the packrun's
+    ''' facility, which is then tipped; tipping the whole weight tips the bin as it stands.
+    ''' </summary>
+    Public Function TipPartBin(binNumber As String, totalWeight As Decimal, weightToTip As Decimal, packrunId As Integer, mixedBatchBin As Boolean, deviceName As String) As String Implements IPrintingService.TipPartBin
+        Try
+            If weightToTip >= totalWeight Then
+                Return TipBin(binNumber, packrunId, 0D, False, deviceName)
+            End If
+
+            Dim sourceBin As New Pallet(MainSysArgs)
+            Dim res As IMethodResult = sourceBin.OpenRecordByPalletNumber(binNumber)
+            If res.Result <> IMethodResult.MethodResultStatus.Success Then
+                Throw New Exception(String.Format("Error opening bin - {0}", res.ErrorMessage))
+            End If
+
+            Dim packrun As New Packrun(MainSysArgs)
+            packrun.OpenRecord(packrunId)
+
+            Dim newBin As New Pallet(MainSysArgs)
+            res = SplitBin(sourceBin, weightToTip, packrun.FacilityId, newBin)
+            If res.Result <> IMethodResult.MethodResultStatus.Success Then
+                Throw New Exception(res.ErrorMessage)
+            End If
+
+            Return TipBin(newBin.LookupField, packrunId, 0D, False, deviceName)
+        Catch ex As Exception
+            Return ex.Message
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Tips some packs of a pallet. The packs in packsToTip (column PackNumber) are split onto a
+    ''' new pallet in the packrun's facility, which is then tipped; tipping every pack tips the
+    ''' pallet as it stands.
+    ''' </summary>
+    Public Function TipPartPallet(palletNumber As String, totalPacks As Integer, packsToTip As DataTable, packrunId As Integer, mixedBatchPallet As Boolean, deviceName As String) As String Implements IPrintingService.TipPartPallet
+        Try
+            If packsToTip.Rows.Count >= totalPacks Then
+                Return TipBin(palletNumber, packrunId, 0D, False, deviceName)
+            End If
+
+            Dim sourcePallet As New Pallet(MainSysArgs)
+            Dim res As IMethodResult = sourcePallet.OpenRecordByPalletNumber(palletNumber)
+            If res.Result <> IMethodResult.MethodResultStatus.Success Then
+                Throw New Exception(String.Format("Error opening pallet - {0}", res.ErrorMessage))
+            End If
+
+            Dim packrun As New Packrun(MainSysArgs)
+            packrun.OpenRecord(packrunId)
+
+            Dim palletToTip As New Pallet(MainSysArgs)
+            res = SplitPallet(sourcePallet, (From r As DataRow In packsToTip.Rows Select r.NzStr("PackNumber")).ToList, packrun.FacilityId, palletToTip)
+            If res.Result <> IMethodResult.MethodResultStatus.Success Then
+                Throw New Exception(res.ErrorMessage)
+            End If
+
+            Return TipBin(palletToTip.LookupField, packrunId, 0D, False, deviceName)
+        Catch ex As Exception
+            Return ex.Message
+        End Try
+    End Function
     Private Function SplitBin(sourceBin As Pallet, weightToTip As Decimal, runFacilityId As Integer,
                               ByRef newBin As Pallet) As IMethodResult
         Dim errorMessage As String = String.Empty

@@ -167,7 +167,7 @@ Partial Public Class PrintingService
         Try
             Dim lc As New LocationRoom(MainSysArgs)
 
-            t = lc.GetPalletsFromRoom(roomCode, facilityid)
+            t = lc.GetPalletsFromRoom(roomCode, facilityid, String.Empty)
 
             If t.Rows.Count > 0 Then
                 Return t
@@ -518,8 +518,8 @@ Partial Public Class PrintingService
     Public Function CreateOrders(ByVal orders As List(Of MobileOrderModel)) As MobileReturnResponse(Of List(Of MobileOrderModel)) Implements IFreshMobileContract.CreateOrders
         Dim response As New MobileReturnResponse(Of List(Of MobileOrderModel))
         Try
-            Util.WrapActionInTransaction(MainSysArgs, Function(tran) As IMethodResult
-                                                          Return OrderDataLock.CreateOrders(MainSysArgs, orders, tran)
+            Torvovia.Core.Util.WrapActionInTransaction(MainSysArgs, Function(tran) As IMethodResult
+                                                          Return New MobileOrderingHelper(MainSysArgs, tran).CreateOrders(orders)
                                                       End Function)
             response.Data = orders
         Catch mrex As MethodResultException
@@ -538,8 +538,8 @@ Partial Public Class PrintingService
     Public Function UpdateOrders(ByVal orders As List(Of MobileOrderModel)) As MobileReturnResponse(Of List(Of MobileOrderModel)) Implements IFreshMobileContract.UpdateOrders
         Dim response As New MobileReturnResponse(Of List(Of MobileOrderModel))
         Try
-            Dim mr = Util.WrapActionInTransaction(MainSysArgs, Function(tran) As IMethodResult
-                                                                   Return OrderDataLock.UpdateOrders(MainSysArgs, orders, tran)
+            Dim mr = Torvovia.Core.Util.WrapActionInTransaction(MainSysArgs, Function(tran) As IMethodResult
+                                                                   Return New MobileOrderingHelper(MainSysArgs, tran).UpdateOrders(orders)
                                                                End Function)
             response.Response = New MobileResponseModel(mr)
             response.Data = orders
@@ -559,8 +559,8 @@ Partial Public Class PrintingService
     Public Function CreateOrderLines(ByVal orderLines As List(Of MobileOrderLineModel)) As MobileReturnResponse(Of List(Of MobileOrderLineModel)) Implements IFreshMobileContract.CreateOrderLines
         Dim response As New MobileReturnResponse(Of List(Of MobileOrderLineModel))
         Try
-            Dim mr = Util.WrapActionInTransaction(MainSysArgs, Function(tran) As IMethodResult
-                                                                   Return OrderLineDataLock.CreateOrderLines(MainSysArgs, orderLines, tran)
+            Dim mr = Torvovia.Core.Util.WrapActionInTransaction(MainSysArgs, Function(tran) As IMethodResult
+                                                                   Return New MobileOrderingHelper(MainSysArgs, tran).CreateOrderLines(orderLines)
                                                                End Function)
             response.Response = New MobileResponseModel(mr)
             response.Data = orderLines
@@ -576,8 +576,8 @@ Partial Public Class PrintingService
     Public Function UpdateOrderLines(ByVal orderLines As List(Of MobileOrderLineModel)) As MobileReturnResponse(Of List(Of MobileOrderLineModel)) Implements IFreshMobileContract.UpdateOrderLines
         Dim response As New MobileReturnResponse(Of List(Of MobileOrderLineModel))
         Try
-            Dim mr = Util.WrapActionInTransaction(MainSysArgs, Function(tran) As IMethodResult
-                                                                   Return OrderLineDataLock.UpdateOrderLines(MainSysArgs, orderLines, tran)
+            Dim mr = Torvovia.Core.Util.WrapActionInTransaction(MainSysArgs, Function(tran) As IMethodResult
+                                                                   Return New MobileOrderingHelper(MainSysArgs, tran).UpdateOrderLines(orderLines)
                                                                End Function)
             response.Response = New MobileResponseModel(mr)
             response.Data = orderLines

@@ -33,7 +33,7 @@ Partial Public Class PrintingService
     Private Sub AddZBulkLicense()
         Z.BulkOperations.LicenseManager.AddLicense("[LICENSE_NAME]", "[LICENSE_KEY]")
         Dim msg = String.Empty
-        If Not LicenseManager.ValidateLicense(msg, ProviderType.SqlServer) Then
+        If Not Z.BulkOperations.LicenseManager.ValidateLicense(msg, ProviderType.SqlServer) Then
             ' Log validation error
             Dim licenseLog As New AppLog(_sysArgs)
             licenseLog.AppLogKey = "ZBulk License Issue"
@@ -144,7 +144,7 @@ Partial Public Class PrintingService
     Public Function DespatchProducts(ByVal orderId As Integer, ByVal productData As Byte(), Optional ByRef errMsg As String = "", Optional ByRef unavailableStock As String() = Nothing) As Byte() Implements IPrintingService.DespatchProducts
         Dim newPalletId As Integer
         Dim result As IMethodResult
-        Dim products As DataTable = Util.GetDataTableFromCompressedBytes(productData)
+        Dim products As DataTable = DorleZa.BusinessObjects.Util.GetDataTableFromCompressedBytes(productData)
         Dim despatchOrder As New Order(MainSysArgs)
         despatchOrder.OpenRecord(orderId)
         Dim despatchId As Integer = CInt(despatchOrder.Despatches.First().ID)
@@ -220,7 +220,7 @@ Partial Public Class PrintingService
             errMsg = result.ErrorMessage
             Return Nothing
         End If
-        Return Util.GetCompressedDataTableBytes(products)
+        Return DorleZa.BusinessObjects.Util.GetCompressedDataTableBytes(products)
     End Function
 
     Public Function PartAllocatePallet(ByVal despatchId As Integer, ByVal palletNumber As String) As String Implements IPrintingService.PartAllocatePallet
@@ -233,6 +233,21 @@ Partial Public Class PrintingService
 
     Public Function RemovePartAllocatePack(ByVal despatchId As Integer, ByVal packNumber As String, ByVal allocateMode As Boolean) As String Implements IPrintingService.RemovePartAllocatePack
         Return New Despatcher(MainSysArgs).UndespatchPack(despatchId, packNumber, allocateMode).ErrorMessage
+    End Function
+
+    ''' <summary>
+    ''' The despatch's part-allocated pallets and its despatched packs, as the tables
+    ''' PartAllocatedPallets and DespatchedPacks.
+    ''' </summary>
+    Public Function GetDispatchPartAllocationData(ByVal despatchId As Integer) As DataSet Implements IPrintingService.GetDispatchPartAllocationData
+        Dim ds As New DataSet
+        Dim partPalletsDt As DataTable = New DespatchAllocatePartPallet(MainSysArgs).ListAsDataTableByDespatchId(despatchId, Now)
+        partPalletsDt.TableName = "PartAllocatedPallets"
+        Dim packsDt As DataTable = New Despatch(MainSysArgs).FetchListofDespatchedPacks(despatchId)
+        packsDt.TableName = "DespatchedPacks"
+        ds.Tables.Add(partPalletsDt)
+        ds.Tables.Add(packsDt)
+        Return ds
     End Function
 
     Public Function GetPrintingStationInfo(ByVal printingStationId As Integer, ByVal stream As Byte()) As Byte() Implements IPrintingService.GetPrintingStationInfo

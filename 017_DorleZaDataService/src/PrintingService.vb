@@ -267,7 +267,7 @@ Partial Public Class PrintingService
         Return labelPrinter.IsReprint(palletIds, palletCardTypeId, palletCardFormatId)
     End Function
 
-    Public Function LoadPacksToCreate(packJob As PackJob) As Integer Implements IPrintingService.LoadPacksToCreate
+    Public Function LoadPacksToCreate(packJob As PackJob) As Integer
         Dim flas As New ProductToPalletType.FilterArguments
         Dim pp2p As New ProductToPalletType(_sysArgs)
 
@@ -456,7 +456,7 @@ Partial Public Class PrintingService
 
         ' Id -1 is always excluded, and only in-progress packruns are listed.
         fa.Id("<>") = -1
-        fa.PackrunStatusId("=") = PackRun.PackrunStatus.InProgress
+        fa.PackrunStatusId("=") = PackrunStatus.PackrunStatusIndex.InProgress
 
 
         ' A grader or facility ID of zero or less applies no filter on that field.
@@ -477,7 +477,7 @@ Partial Public Class PrintingService
         Dim pa As New Packrun(MainSysArgs)
 
         fa.Id("<>") = -1
-        fa.PackrunStatusId("=") = PackRun.PackrunStatus.InProgress
+        fa.PackrunStatusId("=") = PackrunStatus.PackrunStatusIndex.InProgress
 
 
         ' A facility ID of zero or less returns in-progress packruns for every facility.
@@ -551,7 +551,32 @@ Partial Public Class PrintingService
         Return msg
     End Function
 
-    Public Function GetPalletNumberByExternalPalletNumber(externalPalletNumber As String, ByRef resultSuccess As Boolean) As String Implements IPrintingService.GetPalletNumberByExternalPalletNumber
+    ''' <summary>
+    ''' Tips one bin onto the packrun. When bins are weighed at tipping and a weight is given, the
+    ''' weight is shared evenly over the bin's packs. Returns an empty string on success and the
+    ''' message on failure.
+    ''' </summary>
+    Public Function TipBin(palletNumber As String, packrunId As Integer, binWeight As Decimal, ByRef preValidatedForBinWeight As Boolean, deviceName As String) As String Implements IPrintingService.TipBin
+        Try
+            Dim enableBinWeightAtTip As Boolean = Registry.AppReg(MainSysArgs).EnableBinWeightAtTipping
+            Dim fa As New vw_PalletTipData.FilterArguments
+            fa.PalletNumber("=") = palletNumber
+
+            Dim palletList As DataTable = New vw_PalletTipData(MainSysArgs, Nothing).ListAsDataTable(fa)
+            Dim useBinTipWeight As Boolean = enableBinWeightAtTip AndAlso binWeight > 0 AndAlso palletList.Rows.Count > 0
+            Dim packWeight As Decimal = If(useBinTipWeight, binWeight / palletList.Rows.Count, 0D)
+
+            Dim mr As Torvovia.Interfaces.IMethodResult = New Pallet(MainSysArgs).TipPalletsToPackrun(palletList, packrunId, useBinTipWeight, packWeight, preValidatedForBinWeight, deviceName)
+            If mr.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
+                Return mr.ErrorMessage
+            End If
+
+            Return String.Empty
+        Catch ex As Exception
+            Return ex.Message
+        End Try
+    End Function
+    Public Function GetPalletNumberByExternalPalletNumber(externalPalletNumber As String, ByRef resultSuccess As Boolean) As String
         Dim palletRecord As Pallet
         Dim pallets As List(Of Pallet)
         Dim fa As Pallet.FilterArguments

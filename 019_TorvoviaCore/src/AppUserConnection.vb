@@ -11,7 +11,7 @@ Partial Public Class AppUserConnection
     Public Const ClassNameToText As String = "App User Connection"
     Public Const TABLE_NAME As String = "[Core].[AppUserConnection]"
     Public Const PRIMARY_KEY_FIELDNAME As String = "AppUserConnectionId"
-    Public Const DISPLAY_FIELDNAME As String = "MachineName"
+    Public Const DISPLAY_FIELDNAME As String = "ComputerName"
 #End Region
 
 #Region "Names"
@@ -49,20 +49,20 @@ Partial Public Class AppUserConnection
             mDataRow("AppUserConnectionActionID") = value
         End Set
     End Property
-    Public Property MachineName As String
+    Public Property ComputerName As String
         Get
-            Return CStr(Data.Nz(mDataRow("MachineName"), String.Empty))
+            Return CStr(Data.Nz(mDataRow("ComputerName"), String.Empty))
         End Get
         Set(value As String)
-            mDataRow("MachineName") = value
+            mDataRow("ComputerName") = value
         End Set
     End Property
-    Public Property Dated As Date
+    Public Property LastActivity As Date
         Get
-            Return CDate(Data.Nz(mDataRow("Dated"), EmptyDateValue))
+            Return CDate(Data.Nz(mDataRow("LastActivity"), EmptyDateValue))
         End Get
         Set(value As Date)
-            mDataRow("Dated") = value
+            mDataRow("LastActivity") = value
         End Set
     End Property
     Public Property Information As String
@@ -92,6 +92,9 @@ Partial Public Class AppUserConnection
     Public Function ListAsAppUserConnectionsByAppUserID(ByVal appUserId As Integer) As List(Of AppUserConnection)
         Return ListByField(Of AppUserConnection)("AppUserId", appUserId)
     End Function
+    Public Overrides Function FetchListTestUnique(ByVal datTable As DataTable, ByVal row As DataRow) As Boolean
+        Return Data.IsRecordUniqueInDataTable(datTable, row, GetMappedFieldNames({"AppUserId", DISPLAY_FIELDNAME}))
+    End Function
     Public Function DeleteRecordsByAppUserID(ByVal appUserId As Integer, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As IMethodResult
         Return DeleteRecordsByField("AppUserId", appUserId, broadCastEvents, ignoreWarnings)
     End Function
@@ -99,16 +102,16 @@ Partial Public Class AppUserConnection
     ''' Records a log in of the user from the machine, on the user's row for that machine (added if missing).
     ''' </summary>
     Public Function UpdateAppUserConnectionForLogin(ByVal appUserId As Integer, ByVal machineName As String) As IMethodResult
-        Dim existing As AppUserConnection = ListAsAppUserConnectionsByAppUserID(appUserId).FirstOrDefault(Function(c) String.Equals(c.MachineName, machineName, StringComparison.OrdinalIgnoreCase))
+        Dim existing As AppUserConnection = ListAsAppUserConnectionsByAppUserID(appUserId).FirstOrDefault(Function(c) String.Equals(c.ComputerName, machineName, StringComparison.OrdinalIgnoreCase))
         If existing Is Nothing Then
             AddNew()
             Me.AppUserId = appUserId
-            Me.MachineName = machineName
+            Me.ComputerName = machineName
         Else
             OpenRecord(existing.ID)
         End If
         AppUserConnectionActionID = AppUserConnectionAction.AppUserConnectionActionIndex.Login
-        Dated = mSysArgs.GetServerDate
+        LastActivity = mSysArgs.GetServerDate
         Return SaveRecord(False)
     End Function
 #End Region
@@ -116,12 +119,12 @@ Partial Public Class AppUserConnection
 #Region "Data Table"
     Protected Overrides Sub mDataTableInit()
         mDataTable = New DataTable(TABLE_NAME)
-        TypedDataSetSupport.AddColumns(mDataTable, TABLE_NAME, PRIMARY_KEY_FIELDNAME, GetType(Integer), "AppUserId", GetType(Integer), "AppUserConnectionActionID", GetType(Integer), "MachineName", GetType(String), "Dated", GetType(Date), "Information", GetType(String), "DeletedDate", GetType(Date), "CreatedDateTime", GetType(Date), "ConcurTimeStamp", GetType(Byte()))
+        TypedDataSetSupport.AddColumns(mDataTable, TABLE_NAME, PRIMARY_KEY_FIELDNAME, GetType(Integer), "AppUserId", GetType(Integer), "AppUserConnectionActionID", GetType(Integer), "ComputerName", GetType(String), "LastActivity", GetType(Date), "Information", GetType(String), "DeletedDate", GetType(Date), "CreatedDateTime", GetType(Date), "ConcurTimeStamp", GetType(Byte()))
         mDataTable.Columns("AppUserConnectionId").DefaultValue = 0
         mDataTable.Columns("AppUserId").DefaultValue = 0
         mDataTable.Columns("AppUserConnectionActionID").DefaultValue = 0
-        mDataTable.Columns("MachineName").DefaultValue = String.Empty
-        mDataTable.Columns("Dated").DefaultValue = EmptyDateValue
+        mDataTable.Columns("ComputerName").DefaultValue = String.Empty
+        mDataTable.Columns("LastActivity").DefaultValue = EmptyDateValue
         mDataTable.Columns("Information").DefaultValue = String.Empty
         mDataTable.Columns("DeletedDate").DefaultValue = EmptyDateValue
     End Sub
@@ -155,12 +158,12 @@ Partial Public Class AppUserConnection
                 SetFilter(TABLE_NAME, "AppUserConnectionActionID", DbType.Int32, value, arithOperator)
             End Set
         End Property
-        Public Property MachineName(Optional ByVal arithOperator As String = "=") As String
+        Public Property ComputerName(Optional ByVal arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(Of String)(TABLE_NAME, "MachineName", String.Empty)
+                Return GetFilterValue(Of String)(TABLE_NAME, "ComputerName", String.Empty)
             End Get
             Set(value As String)
-                SetFilter(TABLE_NAME, "MachineName", DbType.String, value, arithOperator)
+                SetFilter(TABLE_NAME, "ComputerName", DbType.String, value, arithOperator)
             End Set
         End Property
         Public Property DeletedDate(Optional ByVal arithOperator As String = "=") As Date

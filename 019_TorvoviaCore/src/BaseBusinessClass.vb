@@ -15,6 +15,7 @@ Partial Public MustInherit Class BaseBusinessClass
     Implements IExtensibleDataObject, IComparable, IDataObject, IDalvaVanSyncObject, IRadAuditableBusinessObject
     Private _Audit As Audit
     Public Const MULTI_KEY_FIELD_SEPERATOR As String = "__"
+    Public Const OPERATOR_EQUALS As String = BaseFilterArguments.OPERATOR_EQUALS
     Protected Shared ReadOnly Property ConcurrencyErrorMessage As String = "This record has been modified by another user."
     Public SkipDbUniquesness As Boolean
     Protected mSysArgs As ISystemArguments
@@ -539,6 +540,12 @@ Partial Public MustInherit Class BaseBusinessClass
     Public Overridable Function FetchListForGrid(filterArgs As IFilterArguments, orderBySQL As String) As Object Implements IDataObject.FetchListForGrid
         Return FetchList(filterArgs, orderBySQL)
     End Function
+    ''' <summary>
+    ''' Hook for a class whose list orders by an expression that must be rewritten (before to after); the
+    ''' base class orders as asked and changes nothing.
+    ''' </summary>
+    Protected Overridable Sub SetupOrderBy(ByVal beforeExpression As String, ByVal afterExpression As String)
+    End Sub
 
     Public Overridable Function RecordExists(ByVal filterArgs As IFilterArguments) As Boolean Implements IDataObject.RecordExists
         Return Me.RecordCount(filterArgs) > 0

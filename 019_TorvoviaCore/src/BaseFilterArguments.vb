@@ -35,6 +35,16 @@ Imports Torvovia.Interfaces
     Private Const ARITHOPERATOR_EQUALS As String = "="
     Public Const RANGE_FROM_SUFFIX As String = "_From"
     Public Const RANGE_TO_SUFFIX As String = "_To"
+    ''' <summary>
+    ''' The equals operator under the names that derived filter arguments give their default operator.
+    ''' </summary>
+    Public Const EQUALS_OPERATOR As String = Constants.EqualsOperator
+    Public Const ExactMatchOperator As String = EQUALS_OPERATOR
+    Public Const IS_EQUAL_TO_OPERATOR As String = EQUALS_OPERATOR
+    Public Const OpEquals As String = EQUALS_OPERATOR
+    Public Const OPERATOR_EQUAL As String = EQUALS_OPERATOR
+    Public Const OPERATOR_EQUALS As String = EQUALS_OPERATOR
+    Public Const cEqualToArg As String = EQUALS_OPERATOR
 
     Public Sub New()
         ' InitDefaults runs from the base constructor. An override in a derived class therefore

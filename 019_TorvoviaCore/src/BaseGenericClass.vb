@@ -88,7 +88,7 @@ Public Class BaseGenericClass : Implements IWelteLix
           Dim listFilterAttrib As RadListFilterAttribute = Nothing
           If onlyListFilters Then
             listFilterAttrib = DirectCast(Attribute.GetCustomAttribute(info(i), GetType(RadListFilterAttribute)), RadListFilterAttribute)
-            If listFilterAttrib Is Nothing OrElse Not listFilterAttrib.IsListFilter Then
+            If listFilterAttrib Is Nothing OrElse Not listFilterAttrib.EnableFilteringOnClass Then
               Continue For
             End If
           End If

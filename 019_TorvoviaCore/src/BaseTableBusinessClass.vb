@@ -124,10 +124,12 @@ Public MustInherit Class BaseTableBusinessClass
         Return FetchListForComboControl(filterArgs)
     End Function
     ''' <summary>
-    ''' True when no other row of the grid's table holds the row's display value.
+    ''' True when no other row of the grid's table holds the same values in every record column the grid shows
+    ''' (the key, time stamp and creation time aside); a class with a natural key narrows this to that key.
     ''' </summary>
     Public Overridable Function FetchListTestUnique(ByVal datTable As DataTable, ByVal row As DataRow) As Boolean
-        Return Data.IsRecordUniqueInDataTable(datTable, row, GetMappedFieldNames({DisplayMember}))
+        Dim fields As String() = GetMappedFieldNames(GetFieldNames().Where(Function(f) f <> PrimaryKeyFieldName AndAlso f <> TIMESTAMP_FIELDNAME AndAlso f <> "CreatedDateTime").ToArray)
+        Return Data.IsRecordUniqueInDataTable(datTable, row, fields.Where(Function(f) datTable.Columns.Contains(f)).ToArray)
     End Function
     Public Overrides Function FetchDataSet(ByVal fetchName As String, ByVal filterArgs As IFilterArguments) As DataSet
         Dim ds As New DataSet(fetchName)

@@ -59,6 +59,7 @@ GO
 CREATE TABLE [Core].[AppUserConnection] (
   [AppUserConnectionID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [AppUserID] INT DEFAULT 0,
   [ComputerName] NVARCHAR(100) DEFAULT '', [AppUserConnectionActionID] INT DEFAULT 0, [LastActivity] DATETIME NULL,
+  [Information] NVARCHAR(MAX) DEFAULT '',
   [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
   [ConcurTimeStamp] ROWVERSION NOT NULL
 )

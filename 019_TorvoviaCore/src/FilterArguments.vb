@@ -4,6 +4,8 @@ Imports Torvovia.Interfaces
 Public Class FilterArguments
     Inherits BaseFilterArguments
 
+    Public Const _DEFAULT_ARITH_OPERATOR As String = EQUALS_OPERATOR
+
     Public Sub New()
         
     End Sub

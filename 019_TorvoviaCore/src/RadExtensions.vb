@@ -282,6 +282,24 @@ Public Module RadExtensions
 
 #Region " DataTable and DataRow extensions "
     ''' <summary>
+    ''' Adds a column of type T whose value in the rows already there, and in new rows, is defaultValue.
+    ''' </summary>
+    <Extension()>
+    Public Function AddColumn(Of T)(table As DataTable, columnName As String, defaultValue As T) As DataColumn
+        Dim column As New DataColumn(columnName, If(Nullable.GetUnderlyingType(GetType(T)), GetType(T))) With {.DefaultValue = defaultValue}
+        table.Columns.Add(column)
+        Return column
+    End Function
+
+    ''' <summary>
+    ''' Adds a text column that starts empty.
+    ''' </summary>
+    <Extension()>
+    Public Function AddColumn(table As DataTable, columnName As String) As DataColumn
+        Return table.AddColumn(Of String)(columnName, String.Empty)
+    End Function
+
+    ''' <summary>
     ''' Will get the value for the named field. If the value is DBNull then
     ''' it will return the value passed in as "ifNull" - or DBNull if the "ifNull"
     ''' wasn't specified.

@@ -198,7 +198,7 @@ Public Class AboutForm
     Public Sub CopyInfoToClipboard()
         Dim sb As New StringBuilder
         sb.Append("Application: ")
-        sb.AppendLine(Application.ProductName)
+        sb.AppendLine(System.Windows.Forms.Application.ProductName)
         sb.AppendLine()
         sb.AppendLine("Modules:")
 

@@ -14,7 +14,7 @@ Imports Torvovia.Interfaces
 Public Class AppLogListControl
 
 #Region "Initialise Control with sysargs"
-  Public Sub Init(businessObject As AppLog)
+  Public Overloads Sub Init(businessObject As AppLog)
     ' Both the object and its SysArgs are required, because InitCommon reads everything from them.
     If businessObject Is Nothing Then
       Throw New ArgumentNullException("businessObject")

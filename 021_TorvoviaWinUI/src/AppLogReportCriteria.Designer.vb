@@ -118,7 +118,7 @@ Partial Class AppLogReportCriteria
         rsYseNoAnyIsFlagged.Name = "rsYseNoAnyIsFlagged"
         rsYseNoAnyIsFlagged.Size = New Size(280, 20)
         rsYseNoAnyIsFlagged.TabIndex = 8
-        rsYseNoAnyIsFlagged.YesNoAnyState = Core.Data.YesNoAnyState.YesState
+        rsYseNoAnyIsFlagged.YesNoAnyState = Core.Data.YesNoAnyState.Yes
         ' 
         ' LblrsYseNoAnyIsFlaggedCaption
         ' 

@@ -81,7 +81,7 @@ Public Class AppLogReportCriteria
         AppLogKey = ""
         ' Nothing is passed to the multi-select to clear its selected IDs.
         AppUserIds = Nothing
-        IsFlagged = YesNoAnyState.AnyState
+        IsFlagged = YesNoAnyState.Any
 
     End Sub
 

@@ -14,7 +14,7 @@ Public Class AppObjectAuditActionToRecordListControl
         ' Add any initialization after the InitializeComponent() call.
 
     End Sub
-    Public Sub Init(ByVal businessObject As AppObjectAuditActionToRecord)
+    Public Overloads Sub Init(ByVal businessObject As AppObjectAuditActionToRecord)
 
         ' the businessObject may already be assigned
         If businessObject Is Nothing Then Throw New ArgumentNullException(NameOf(businessObject))
@@ -127,13 +127,13 @@ Public Class AppObjectAuditActionToRecordListControl
 
         AutoRefreshOnFilterChanged = tmp
     End Sub
-    Private Sub AppObjectAuditActionToRecordListControl_FetchGridArguments(sender As Object, gridRefreshArgs As BaseListControl.GridRefreshArguments) Handles Me.FetchGridArguments
+    Private Sub AppObjectAuditActionToRecordListControl_FetchGridArguments(sender As Object, gridRefreshArgs As GridRefreshArguments) Handles Me.FetchGridArguments
 
         Dim filterArgs As New AppObjectAuditActionToRecord.FilterArguments
         With filterArgs
 
             ' No filter is added when the value is 0, so every record is fetched.
-            If AuditActionId <> 0 Then .AddFilterArgument(AppObjectAuditActionToRecord.Constants.Cn_AuditActionId, "=", AuditActionId)
+            If AuditActionId <> 0 Then .AuditActionId("=") = AuditActionId
 
         End With
 

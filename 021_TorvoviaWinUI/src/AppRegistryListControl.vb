@@ -100,7 +100,7 @@ Public Class AppRegistryListControl
 #End Region
 
 #Region " Abstract Implementation implementation"
-    Private Sub AppRegistryListControl_FetchGridArguments(ByVal sender As Object, ByVal gridRefreshArgs As BaseListControl.GridRefreshArguments) Handles MyBase.FetchGridArguments
+    Private Sub AppRegistryListControl_FetchGridArguments(ByVal sender As Object, ByVal gridRefreshArgs As GridRefreshArguments) Handles MyBase.FetchGridArguments
         Dim filters As New AppRegistry.FilterArguments
         gridRefreshArgs.FilterArgs = filters
     End Sub

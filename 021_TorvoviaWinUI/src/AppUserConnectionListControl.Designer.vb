@@ -250,7 +250,7 @@ Partial Class AppUserConnectionListControl
         Me.Appearance.BackColor = System.Drawing.SystemColors.Control
         Me.Appearance.Options.UseBackColor = True
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.GridLayoutPreserve = Torvovia.WinUI.BaseListControl.GridLayoutPeserveOption.Off
+        Me.GridLayoutPreserve = Torvovia.WinUI.GridLayoutPeserveOption.Off
         Me.Mode = Torvovia.WinUI.Application.ListFormMode.Normal
         Me.Name = "AppUserConnectionListControl"
         Me.Size = New System.Drawing.Size(751, 403)

@@ -200,7 +200,7 @@ Public Class AppUserConnectionListControl
         Return HandleGridSave()
     End Function
 
-    Public Overrides Sub DeleteRecordShow(sender As Object, e As Torvovia.WinUI.BaseListControl.DeleteRecordShowArguments)
+    Public Overrides Sub DeleteRecordShow(sender As Object, e As Torvovia.WinUI.DeleteRecordShowArguments)
         Const strMessageTitle As String = "Delete App User Connection Record"
         Dim m As IMethodResult
         Dim arrKeyValues As List(Of Object)
@@ -706,7 +706,7 @@ Public Class AppUserConnectionListControl
         End If
     End Sub
 
-    Public Overrides Sub EditRecordShow(sender As Object, e As Torvovia.WinUI.BaseListControl.EditRecordShowArguments)
+    Public Overrides Sub EditRecordShow(sender As Object, e As Torvovia.WinUI.EditRecordShowArguments)
     End Sub
 
     '   

@@ -971,7 +971,7 @@ Public Class AppUserEdit
                                 Me.Close()
                             End If
 
-                        Case Is = Torvovia.Interfaces.IObjectEvents.zalbeRexAction.DeletePermanent
+                        Case Is = Torvovia.Interfaces.IObjectEvents.zalbeRexAction.RemoveAll
                             Me.Close()
                     End Select
             End Select

@@ -275,7 +275,7 @@ Public Class AppUserGroupEdit
     End Property
 
     Private Sub LdapSamAccountNameControlLoad()
-        CmbLDAPGroupsLoad(
+        ControlLoadsModule.CmbLDAPGroupsLoad(
           mSysArgs, Me.CmbLdapSamAccountName, Torvovia.Interfaces.Constants.addItemIndex.SelectItem)
     End Sub
 

@@ -245,10 +245,7 @@ Public Class AppUserGroupListControl
 				' rows are shown; otherwise the records are mark-deleted. This must match the
 				' condition that adds "PERMANTLY" to the prompt.
 				blnEnforceDelete = Me.AllowEnforcedDelete And (Not Me.HideDeleted)
-				objDeleteResults = Me.BusinessObject.DeleteRecordsByIds(itemIds.ToArray,
-				alwaysDeleteChildren:=False,
-				allowMarkDelete:=True,
-				enforceDelete:=blnEnforceDelete)
+				objDeleteResults = Me.BusinessObject.DeleteRecordsByIds(itemIds.ToArray, False, True, blnEnforceDelete)
 
 				' Cached object events are dropped on failure and committed only after a
 				' successful delete.

@@ -271,9 +271,9 @@ Public Class AppUserGroupToObjectSecurityGroupEdit
     ''' must set the real ids afterwards.
     ''' </summary>
     Public Sub LoadListControls()
-        Call CmbAppUserGroupIdLoad(mSysArgs, CmbAppUserGroupId, Torvovia.Interfaces.Constants.addItemIndex.None, CreatedDateTime)
+        Call ControlLoadsModule.CmbAppUserGroupIdLoad(mSysArgs, CmbAppUserGroupId, Torvovia.Interfaces.Constants.addItemIndex.None, CreatedDateTime)
         AppUserGroupId = 0
-        Call CmbObjectSecurityGroupIdLoad(mSysArgs, CmbObjectSecurityGroupId, Torvovia.Interfaces.Constants.addItemIndex.None, CreatedDateTime)
+        Call ControlLoadsModule.CmbObjectSecurityGroupIdLoad(mSysArgs, CmbObjectSecurityGroupId, Torvovia.Interfaces.Constants.addItemIndex.None, CreatedDateTime)
         ObjectSecurityGroupId = 0
     End Sub
     Public Overloads Sub OpenForm(ByVal id As Integer)

@@ -52,7 +52,7 @@ Partial Class AppUserGroupToObjectSecurityGroupList
         Me.AppUserGroupToObjectSecurityGroupListControl1.LoadingImage = Nothing
         Me.AppUserGroupToObjectSecurityGroupListControl1.LoadingImageSizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
         Me.AppUserGroupToObjectSecurityGroupListControl1.Location = New System.Drawing.Point(12, 12)
-        Me.AppUserGroupToObjectSecurityGroupListControl1.Mode = Torvovia.Application.ListFormMode.Normal
+        Me.AppUserGroupToObjectSecurityGroupListControl1.Mode = Torvovia.WinUI.Application.ListFormMode.Normal
         Me.AppUserGroupToObjectSecurityGroupListControl1.Name = "AppUserGroupToObjectSecurityGroupListControl1"
         Me.AppUserGroupToObjectSecurityGroupListControl1.NewRowOnTop = False
         Me.AppUserGroupToObjectSecurityGroupListControl1.PreserveGridLayoutOnRefresh = True

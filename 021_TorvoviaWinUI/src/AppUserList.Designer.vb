@@ -44,7 +44,7 @@ Partial Class AppUserList
         Me.AppUserListControl1.FilterGroupText = "List Filters"
         Me.AppUserListControl1.GridEditable = False
         Me.AppUserListControl1.GridLayoutKey = Nothing
-        Me.AppUserListControl1.GridLayoutPreserve = Torvovia.GridLayoutPeserveOption.Off
+        Me.AppUserListControl1.GridLayoutPreserve = Torvovia.WinUI.GridLayoutPeserveOption.Off
         Me.AppUserListControl1.GridUpdateInProgress = False
         Me.AppUserListControl1.IgnoreObjectEvents = False
         Me.AppUserListControl1.KeyFieldName = ""
@@ -52,7 +52,7 @@ Partial Class AppUserList
         Me.AppUserListControl1.LoadingImage = Nothing
         Me.AppUserListControl1.LoadingImageSizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
         Me.AppUserListControl1.Location = New System.Drawing.Point(12, 12)
-        Me.AppUserListControl1.Mode = Torvovia.Application.ListFormMode.Normal
+        Me.AppUserListControl1.Mode = Torvovia.WinUI.Application.ListFormMode.Normal
         Me.AppUserListControl1.Name = "AppUserListControl1"
         Me.AppUserListControl1.NewRowOnTop = False
         Me.AppUserListControl1.PreserveGridLayoutOnRefresh = True

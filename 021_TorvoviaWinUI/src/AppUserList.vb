@@ -7,7 +7,7 @@ Public Class AppUserList : Inherits Torvovia.WinUI.BaseForms.BaseListForm
         'This call is required by the Windows Form Designer.
         Me.InitializeComponent()
 
-        Torvovia.Application.Forms.Add(Me)
+        Application.Forms.Add(Me)
 
         If sysArgs Is Nothing Then Throw New ArgumentNullException("sysArgs", "sysArgs is null.")
         mSysArgs = sysArgs
@@ -22,7 +22,7 @@ Public Class AppUserList : Inherits Torvovia.WinUI.BaseForms.BaseListForm
         objObjectEvents = Nothing
         mSysArgs = Nothing
         ' Undoes the Forms.Add done in the constructor.
-        Torvovia.Application.Forms.Remove(Me)
+        Application.Forms.Remove(Me)
     End Sub
 
     Public Property AllowMultiSelect() As Boolean
@@ -96,7 +96,7 @@ Public Class AppUserList : Inherits Torvovia.WinUI.BaseForms.BaseListForm
         End If
     End Sub
 
-    Private Sub AppUserList_ModeChanged(ByVal value As Torvovia.Application.ListFormMode) Handles Me.ModeChanged
+    Private Sub AppUserList_ModeChanged(ByVal value As Application.ListFormMode) Handles Me.ModeChanged
         Me.AppUserListControl1.Mode = Me.Mode
 
         If value = Application.ListFormMode.SelectMode Then

@@ -162,7 +162,7 @@ Public Class AppUserListControl
 #Region " FetchGridArguments Handling "
 
     'Is called when RefreshData or DeletedDate changed
-    Private Sub AppUserListControl_FetchGridArguments(ByVal sender As System.Object, ByVal gridRefreshArgs As Torvovia.WinUI.BaseListControl.GridRefreshArguments) Handles MyBase.FetchGridArguments
+    Private Sub AppUserListControl_FetchGridArguments(ByVal sender As System.Object, ByVal gridRefreshArgs As Torvovia.WinUI.GridRefreshArguments) Handles MyBase.FetchGridArguments
         Dim filterValues As New AppUser.FilterArguments()
         With filterValues
             ' AppUserTypeId is an Integer used as a condition here, so any nonzero type filters

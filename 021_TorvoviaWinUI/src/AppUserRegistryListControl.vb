@@ -205,7 +205,7 @@ Partial Public Class AppUserRegistryListControl
 #Region " RefreshData "
 
     Private Sub AppUserRegistryListControl_FetchGridArguments(ByVal sender As Object, _
-                                                              ByVal gridRefreshArgs As BaseListControl.GridRefreshArguments) _
+                                                              ByVal gridRefreshArgs As GridRefreshArguments) _
         Handles Me.FetchGridArguments
 
         Dim filterArgs As New AppUserRegistry.FilterArguments
@@ -213,7 +213,7 @@ Partial Public Class AppUserRegistryListControl
             ' AppUserId is an Integer, so this compares with 0. When it is 0, no filter is set and
             ' rows for all users are loaded.
             If AppUserId <> Nothing Then
-                .AppUserId = New DBBinaryOperator("=", AppUserId)
+                .AppUserId("=") = AppUserId
             End If
         End With
 
@@ -248,7 +248,7 @@ Partial Public Class AppUserRegistryListControl
 
 #Region " EditRecord "
 
-    Public Overrides Sub EditRecordShow(ByVal sender As Object, ByVal e As BaseListControl.EditRecordShowArguments)
+    Public Overrides Sub EditRecordShow(ByVal sender As Object, ByVal e As EditRecordShowArguments)
         Dim appUserRegistryEditControl As AppUserRegistryEdit
         Dim appUserRegistryId As Integer = 0
         Try
@@ -273,7 +273,7 @@ Partial Public Class AppUserRegistryListControl
                     appUserRegistryId = e.KeyValues
                 End If
                 'search for existing control
-                For Each openForm As Form In Application.OpenForms()
+                For Each openForm As Form In System.Windows.Forms.Application.OpenForms()
                     If openForm.Name = "AppUserRegistryEdit" AndAlso Not openForm.IsDisposed Then
                         appUserRegistryEditControl = CType(openForm, AppUserRegistryEdit)
                         If CInt(appUserRegistryEditControl.Id) = appUserRegistryId Then 'found it  
@@ -303,7 +303,7 @@ Partial Public Class AppUserRegistryListControl
 
 #Region " DeleteRecord "
 
-    Public Overrides Sub DeleteRecordShow(ByVal sender As Object, ByVal e As BaseListControl.DeleteRecordShowArguments)
+    Public Overrides Sub DeleteRecordShow(ByVal sender As Object, ByVal e As DeleteRecordShowArguments)
         Dim result As IMethodResult
         Dim deletables As List(Of Object)
         Dim formName As String = "Delete App User Registry Record"

@@ -130,7 +130,7 @@ Public NotInheritable Class Application
     ''' A LicenseInfo is always returned, never Nothing; BusinessName is only filled when the
     ''' dialog ends with OK, so after a cancel the caller gets a default object.
     ''' </summary>
-    Public Function GetLicenceInfo() As LicenseInfo Implements ISeltaRenWinApplication.GetLicenceInfo
+    Public Function GetLicenceInfo() As LicenseInfo
 
         Dim licenceDialog = New LicenceDialog()
         Dim licenceInfo = New Torvovia.Core.LicenseInfo()
@@ -365,11 +365,11 @@ Public NotInheritable Class Application
 
     Public Shared Sub AddWelteLixNavControlItems(sysArgs As ISystemArguments, busObjectsApplication As Object, navBarCtrl As NavBarControl)
         'get all data list navitems in the assembly on the busObjectsApplication
-        Dim rgDataObjectsTypes = busObjectsApplication.GetType().GetTypeInfo().Assembly.DefinedTypes.Where(Function(type) type.ImplementedInterfaces.Any(Function(inter) inter = GetType(IRGDataObject))).ToList()
+        Dim rgDataObjectsTypes = busObjectsApplication.GetType().GetTypeInfo().Assembly.DefinedTypes.Where(Function(type) Not type.IsAbstract AndAlso type.ImplementedInterfaces.Any(Function(inter) inter = GetType(IRGDataObject))).ToList()
         Dim args = New Object() {sysArgs}
 
         For Each datObjType As Type In rgDataObjectsTypes
-            Dim rgDataObj As IRGDataObject = DirectCast(Activator.CreateInstance(datObjType, args), IRGDataObject)
+            Dim rgDataObj As IRGDataObject = DirectCast(Activator.CreateInstance(datObjType, BindingFlags.CreateInstance Or BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.OptionalParamBinding, Nothing, args, Nothing), IRGDataObject)
             Dim menuAtts As MenuAttributes = rgDataObj.MenuAttribs
             If Not menuAtts Is Nothing Then
                 Dim navBarGroup As NavBarGroup = GetWelteLixNavBarGroup(navBarCtrl, menuAtts.MenuGroupName)

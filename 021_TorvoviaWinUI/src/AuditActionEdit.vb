@@ -477,8 +477,8 @@ Partial Public Class AuditActionEdit
                                     Exit Sub
                                 End If
                             End If
-                        ' Remove closes the form whatever key it names.
-                        Case IObjectEvents.zalbeRexAction.Remove
+                        ' RemoveAll closes the form whatever key it names.
+                        Case IObjectEvents.zalbeRexAction.RemoveAll
                             Close()
                     End Select
             End Select

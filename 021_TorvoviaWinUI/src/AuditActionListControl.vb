@@ -15,7 +15,7 @@ Public Class AuditActionListControl
         InitializeComponent()
     End Sub
 
-    Public Sub Init(ByVal businessObject As AuditAction)
+    Public Overloads Sub Init(ByVal businessObject As AuditAction)
 
         ' SysArgs is required because InitCommon reads ObjectEvents and CoreApp from it.
         If (businessObject Is Nothing) Then
@@ -142,7 +142,7 @@ Public Class AuditActionListControl
                 End If
                 ' An edit form already open for the same id is restored, shown and brought forward
                 ' instead of opening a second one. It is rebound to this grid.
-                For Each frm As Form In Application.OpenForms
+                For Each frm As Form In System.Windows.Forms.Application.OpenForms
                     If (frm.Name = "AuditActionEdit") AndAlso Not frm.IsDisposed Then
                         f = CType(frm, AuditActionEdit)
                         If (CType(f.Id, Integer) = i) Then

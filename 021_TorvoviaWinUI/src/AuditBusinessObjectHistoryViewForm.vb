@@ -94,8 +94,8 @@ Public Class AuditBusinessObjectHistoryViewForm
     End Property
 
     Private Sub LoadListControls()
-        CmbAppUserIdLoad(mSysArgs, RiLkpAppUserId, addItemIndex.BlankRow, Now())
-        CmbAuditActionIdLoad(mSysArgs, RiLkpAuditActionId, addItemIndex.BlankRow, Now())
+        ControlLoadsModule.CmbAppUserIdLoad(mSysArgs, RiLkpAppUserId, addItemIndex.BlankRow, Now())
+        ControlLoadsModule.CmbAuditActionIdLoad(mSysArgs, RiLkpAuditActionId, addItemIndex.BlankRow, Now())
     End Sub
 
 #End Region

@@ -293,7 +293,7 @@ Partial Class AuditListControl
         Me.Appearance.Options.UseBackColor = True
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.GridLayoutPreserve = Torvovia.WinUI.GridLayoutPeserveOption.Off
-        Me.Mode = Torvovia.Application.ListFormMode.Normal
+        Me.Mode = Torvovia.WinUI.Application.ListFormMode.Normal
         Me.Name = "AuditListControl"
         Me.Size = New System.Drawing.Size(772, 511)
         CType(Me.riDateEditNoNull.CalendarTimeProperties, System.ComponentModel.ISupportInitialize).EndInit()

@@ -217,7 +217,7 @@ Public Class AuditListControl
 
             If Me.AuditActionId IsNot Nothing Then
                 If Me.AuditActionId <> 0 Then
-                    .AuditActionId.SetOperatorValue("=", Me.AuditActionId)
+                    .AuditActionId("=") = Me.AuditActionId
                 End If
             End If
 
@@ -229,7 +229,7 @@ Public Class AuditListControl
 
             If Me.AppUserId IsNot Nothing Then
                 If Me.AppUserId <> 0 Then
-                    .AppUserId.SetOperatorValue("=", Me.AppUserId)
+                    .AppUserId("=") = Me.AppUserId
                 End If
             End If
 

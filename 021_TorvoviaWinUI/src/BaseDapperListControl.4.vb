@@ -113,9 +113,9 @@ Partial Public Class BaseDapperListControl
         mShowPrintPreviewButton = True
         mShowExportButton = True
         mAllowCancelThreadedLoad = True
-        mUpdateMethod = UpdateMethodIndex.UserClicksSave
+        mUpdateMethod = BaseListControl.UpdateMethodIndex.UserClicksSave
         _ShowTopPanel = True
-        _GridEditAddMethod = GridEditAddMethodIndex.NewGridRow
+        _GridEditAddMethod = BaseListControl.GridEditAddMethodIndex.NewGridRow
         mPreserveGridLayoutOnRefresh = True
         _UseDataObjectAsSource = True
         mInitializing = False
@@ -130,6 +130,7 @@ Partial Public Class BaseDapperListControl
         ' A new worker replaces any instance the designer may have created. Its WithEvents
         ' handlers attach to this one.
         mRefreshDataWorker = New BackgroundWorker()
+        AddHandler Me.gridList.EmbeddedNavigator.ButtonClick, AddressOf Me.gridList_ButtonClick
 
     End Sub
 
@@ -234,7 +235,7 @@ Partial Public Class BaseDapperListControl
         End Set
     End Property
 
-    <DefaultValue(Nothing), Description("Gets or sets the tooltip controller component that controls the appearance, position and content of hints displayed for this control."), Category("Appearance")>
+    <DefaultValue(CStr(Nothing)), Description("Gets or sets the tooltip controller component that controls the appearance, position and content of hints displayed for this control."), Category("Appearance")>
     Public Property ToolTipController() As ToolTipController
         Get
             Return Me.mToolTipController

@@ -119,12 +119,12 @@ Partial Class BaseDapperListControl
     Dim mShowExportButton As Boolean
     Dim mAllowCancelThreadedLoad As Boolean
 
-    Dim mUpdateMethod As UpdateMethodIndex
+    Dim mUpdateMethod As BaseListControl.UpdateMethodIndex
     Dim _ShowTopPanel As Boolean
     Dim mParentKeyColumnName As String
 
     <DefaultValue(0)> _
-    Dim _GridEditAddMethod As GridEditAddMethodIndex
+    Dim _GridEditAddMethod As BaseListControl.GridEditAddMethodIndex
     Event CellValueChanged As CellValueChangedEventHandler
 
     Dim mCurrentBeforeGridPrintEventArguments As BeforeGridPrintEventArguments

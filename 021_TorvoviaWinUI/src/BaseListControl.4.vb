@@ -395,9 +395,9 @@ Partial Class BaseListControl
         End Get
         Set(ByVal value As GridLayoutPeserveOption)
             mGridLayoutPreserve = value
-            ' Any persisted layout option turns PreserveGridLayoutOnRefresh off. Choosing None
+            ' Any persisted layout option turns PreserveGridLayoutOnRefresh off. Choosing Off
             ' afterwards does not turn it back on.
-            If (value <> GridLayoutPeserveOption.None) Then
+            If (value <> GridLayoutPeserveOption.Off) Then
                 Me.PreserveGridLayoutOnRefresh = False
             End If
 

@@ -70,6 +70,23 @@ Partial Public Class BaseListControl
     Public Event CustomDrawCell As CustomDrawCellEventHandler
     Public Event CustomColumnDisplayText As CustomColumnDisplayTextEventHandler
 
+    ''' <summary>
+    ''' When grid edits are saved: when the user clicks Save, or as each row is updated.
+    ''' </summary>
+    Public Enum UpdateMethodIndex
+        UserClicksSave
+        RowUpdated
+    End Enum
+
+    ''' <summary>
+    ''' How Add works on an editable grid: a new grid row, or the record's edit form.
+    ''' </summary>
+    Public Enum GridEditAddMethodIndex
+        ShowAFrom
+        NewGridRow
+        OpenEditForm
+    End Enum
+
 #Region "New Code for 7.0"
 
     Private __SysArgs As ISystemArguments

@@ -9,7 +9,6 @@ Imports DevExpress.XtraPrintingLinks
 
 <System.ComponentModel.ToolboxItem(False)> _
 Partial Public Class BaseReportCriteriaControl
-    Implements Torvovia.Interfaces.IReportCriteriaControl
     Implements Torvovia.Interfaces.IRadProcessObject
 
     Protected Friend WithEvents objObjectEvents As Torvovia.Interfaces.IObjectEvents
@@ -18,7 +17,7 @@ Partial Public Class BaseReportCriteriaControl
     ''' Must run before loading, saving, running a schedule or showing errors outside a scheduled
     ''' run, since all of these use mSysArgs.
     ''' </summary>
-    Public Overridable Sub Init(sysArgs As Interfaces.ISystemArguments) Implements IReportCriteriaControl.Init
+    Public Overridable Sub Init(sysArgs As Interfaces.ISystemArguments) Implements IRadProcessObject.Init
         mSysArgs = sysArgs
         objObjectEvents = mSysArgs.ObjectEvents
     End Sub
@@ -26,7 +25,7 @@ Partial Public Class BaseReportCriteriaControl
     ''' Overrides change the output styles offered, and SupportsReportGenerationOnly reads this
     ''' list.
     ''' </summary>
-    Public Overridable Function GetSupportedReportGenerationMethods() As IReportCriteriaControl.ReportGenerationMethodIndex() Implements IReportCriteriaControl.GetSupportedReportGenerationMethods
+    Public Overridable Function GetSupportedReportGenerationMethods() As IReportCriteriaControl.ReportGenerationMethodIndex()
         Return {IReportCriteriaControl.ReportGenerationMethodIndex.Default, _
                 IReportCriteriaControl.ReportGenerationMethodIndex.GridReport, _
                 IReportCriteriaControl.ReportGenerationMethodIndex.PivotReport_Grid}
@@ -35,7 +34,7 @@ Partial Public Class BaseReportCriteriaControl
     ''' <summary>
     ''' Derived controls must override this, because CreateIfMissing needs it and the base throws.
     ''' </summary>
-    Public Overridable ReadOnly Property ReportGUIDString As String Implements IReportCriteriaControl.ReportGUIDString
+    Public Overridable ReadOnly Property ReportGUIDString As String
         Get
             Throw New System.SystemException("Method missing: Public Overrides ReadOnly Property ReportGUIDString() As String")
         End Get
@@ -44,7 +43,7 @@ Partial Public Class BaseReportCriteriaControl
     ''' Derived controls must override this. The base throws, which RadProcessName turns into an
     ''' empty string.
     ''' </summary>
-    Public Overridable ReadOnly Property ReportTitle As String Implements IReportCriteriaControl.ReportTitle
+    Public Overridable ReadOnly Property ReportTitle As String
         Get
             Throw New System.SystemException("Method missing or needs override: Public Overrides ReadOnly Property ReportTitle() As String")
         End Get
@@ -53,7 +52,7 @@ Partial Public Class BaseReportCriteriaControl
     ''' <summary>
     ''' Registers the control under its GUID string and title, so both must be overridden first.
     ''' </summary>
-    Public Overridable Sub CreateIfMissing(sysArgs As ISystemArguments, reportGroupGUIDString As String) Implements IReportCriteriaControl.CreateIfMissing
+    Public Overridable Sub CreateIfMissing(sysArgs As ISystemArguments, reportGroupGUIDString As String)
         Dim objReportCriteriaControl As New Core.ReportCriteriaControl(sysArgs)
         objReportCriteriaControl.CreateIfMissing(ReportGUIDString, ReportTitle, reportGroupGUIDString)
     End Sub
@@ -65,7 +64,7 @@ Partial Public Class BaseReportCriteriaControl
     ''' Returns True when no methods are listed or all are Default. For example, {Default,
     ''' GridReport} gives False.
     ''' </summary>
-    Public Overridable Function SupportsReportGenerationOnly() As Boolean Implements IReportCriteriaControl.SupportsReportGenerationOnly
+    Public Overridable Function SupportsReportGenerationOnly() As Boolean
         Dim aMethods = GetSupportedReportGenerationMethods()
         If aMethods Is Nothing Then Return True
         If aMethods.Length = 0 Then Return True
@@ -76,7 +75,7 @@ Partial Public Class BaseReportCriteriaControl
         Return bOnlyDefault
     End Function
 
-    Public Overridable Function GetReportGenerationMethodCaption(eMethod As IReportCriteriaControl.ReportGenerationMethodIndex) As String Implements IReportCriteriaControl.GetReportGenerationMethodCaption
+    Public Overridable Function GetReportGenerationMethodCaption(eMethod As IReportCriteriaControl.ReportGenerationMethodIndex) As String
         Select Case eMethod
             Case IReportCriteriaControl.ReportGenerationMethodIndex.Default
                 Return "Report"
@@ -93,16 +92,16 @@ Partial Public Class BaseReportCriteriaControl
         End Select
     End Function
 
-    Public Overridable Sub DockInContainer(container As System.Windows.Forms.Control) Implements IReportCriteriaControl.DockInContainer
+    Public Overridable Sub DockInContainer(container As System.Windows.Forms.Control)
         Parent = container
         Dock = DockStyle.Fill
     End Sub
 
-    Public Overridable Property LoadedReportCriteria As Torvovia.Core.ReportCriteriaControlFilterArgument Implements IReportCriteriaControl.LoadedReportCriteria
+    Public Overridable Property LoadedReportCriteria As Torvovia.Core.ReportCriteriaControlFilterArgument
 
     Protected mSysArgs As ISystemArguments
 
-    Public Overridable ReadOnly Property IsLoadedFromCriteria As Boolean Implements IReportCriteriaControl.IsLoadedFromCriteria
+    Public Overridable ReadOnly Property IsLoadedFromCriteria As Boolean
         Get
             Return LoadedReportCriteria IsNot Nothing
         End Get
@@ -112,7 +111,7 @@ Partial Public Class BaseReportCriteriaControl
     ''' Both empty id forms clear the loaded criteria and return OK without reading a record. An
     ''' open failure is returned as it came.
     ''' </summary>
-    Public Overridable Function LoadCriteria(criteria As IReportCriteriaControl, reportCriteriaControlFilterArgumentID As Guid) As IMethodResult Implements IReportCriteriaControl.LoadCriteria
+    Public Overridable Function LoadCriteria(criteria As IReportCriteriaControl, reportCriteriaControlFilterArgumentID As Guid) As IMethodResult
         If (reportCriteriaControlFilterArgumentID = Guid.Empty) OrElse (reportCriteriaControlFilterArgumentID = Torvovia.Interfaces.Constants.EmptyGuidValue) Then
             LoadedReportCriteria = Nothing
             Return New MethodResult(IMethodResult.MethodResultStatus.OK)
@@ -130,7 +129,7 @@ Partial Public Class BaseReportCriteriaControl
     ''' this control's LoadedReportCriteria is cleared and the error is returned. Grid layouts are
     ''' only restored on extended controls.
     ''' </summary>
-    Public Overridable Function LoadCriteria(criteria As IReportCriteriaControl, args As ReportCriteriaControlFilterArgument) As IMethodResult Implements IReportCriteriaControl.LoadCriteria
+    Public Overridable Function LoadCriteria(criteria As IReportCriteriaControl, args As ReportCriteriaControlFilterArgument) As IMethodResult
         criteria.LoadedReportCriteria = args
         Try
             criteria.SetReportArguments(args.GetFilterArgs)
@@ -151,7 +150,7 @@ Partial Public Class BaseReportCriteriaControl
     ''' Without loaded criteria, a new record is added, so the first save inserts and later saves
     ''' update the same record. Name, description, filters and layouts are overwritten each time.
     ''' </summary>
-    Public Overridable Function SaveCriteria(criteria As IReportCriteriaControl, name As String, description As String) As IMethodResult Implements IReportCriteriaControl.SaveCriteria
+    Public Overridable Function SaveCriteria(criteria As IReportCriteriaControl, name As String, description As String) As IMethodResult
         Dim objResult As IMethodResult = Nothing
         If criteria.IsLoadedFromCriteria = False Then
             LoadedReportCriteria = New Core.ReportCriteriaControlFilterArgument(mSysArgs)
@@ -180,10 +179,10 @@ Partial Public Class BaseReportCriteriaControl
         Return objResult
     End Function
 
-    Public Overridable Function GetCriteriaArguments() As IWelteLix Implements IReportCriteriaControl.GetCriteriaArguments
+    Public Overridable Function GetCriteriaArguments() As IWelteLix Implements IRadProcessObject.GetCriteriaArguments
         Return Nothing
     End Function
-    Public Overridable ReadOnly Property ReportCriteriaControlID As Guid Implements IReportCriteriaControl.ReportCriteriaControlID
+    Public Overridable ReadOnly Property ReportCriteriaControlID As Guid
         Get
             Return Nothing
         End Get
@@ -192,7 +191,7 @@ Partial Public Class BaseReportCriteriaControl
     ''' <summary>
     ''' The process id is the control id, which is Guid.Empty unless overridden.
     ''' </summary>
-    Public Overloads ReadOnly Property RadProcessID As Guid Implements ISchedulable.RadProcessID
+    Public Overloads ReadOnly Property RadProcessID As Guid Implements IRadProcessObject.RadProcessID
         Get
             Return ReportCriteriaControlID
         End Get
@@ -201,7 +200,7 @@ Partial Public Class BaseReportCriteriaControl
     ''' <summary>
     ''' Catches the base ReportTitle exception so a process name is always returned.
     ''' </summary>
-    Public Overridable ReadOnly Property RadProcessName As String Implements ISchedulable.RadProcessName
+    Public Overridable ReadOnly Property RadProcessName As String Implements IRadProcessObject.RadProcessName
         Get
             Try
                 Return ReportTitle
@@ -214,7 +213,7 @@ Partial Public Class BaseReportCriteriaControl
     ''' <summary>
     ''' Always reports Report, and the setter ignores the value.
     ''' </summary>
-    Public Property SubscriptionTypeId As Constants.SubscriptionTypeIndex Implements ISchedulable.SubscriptionTypeId
+    Public Property SubscriptionTypeId As Constants.SubscriptionTypeIndex Implements IRadProcessObject.SubscriptionTypeId
         Get
             Return Constants.SubscriptionTypeIndex.Report
         End Get
@@ -223,13 +222,13 @@ Partial Public Class BaseReportCriteriaControl
         End Set
     End Property
 
-    Public Overridable ReadOnly Property CanSchedule As Boolean Implements ISchedulable.CanSchedule
+    Public Overridable ReadOnly Property CanSchedule As Boolean Implements IRadProcessObject.CanSchedule
         Get
             Return False
         End Get
     End Property
 
-    Public Overridable Sub EmailReport(e As EmailReportArguments) Implements IReportCriteriaControl.EmailReport
+    Public Overridable Sub EmailReport(e As EmailReportArguments)
 
     End Sub
     Public Sub ShowErr(sender As Object, message As String, errStyle As IRenreLorError.ErrorDisplayStyle)
@@ -264,7 +263,7 @@ Partial Public Class BaseReportCriteriaControl
     ''' writes to the schedule log instead of the screen during the run. They stay set after this
     ''' returns, and only Dispose clears them.
     ''' </summary>
-    Public Function RunProcess(process As Interfaces.IRadScheduleProcess, renreLorSchedule As Interfaces.IRenreLorSchedule, broadcastEvents As Boolean) As IMethodResult Implements ISchedulable.RunProcess
+    Public Function RunProcess(process As Interfaces.IRadScheduleProcess, renreLorSchedule As Interfaces.IRenreLorSchedule, broadcastEvents As Boolean) As IMethodResult Implements IRadProcessObject.RunProcess
         _RenreLorSchedule = renreLorSchedule
         _CurrentScheduleProcess = process
 
@@ -383,7 +382,7 @@ Partial Public Class BaseReportCriteriaControl
                 ' subscriber's RegionCode.
                 If SubscriberFilterMatchDataTable IsNot Nothing Then
                     For Each RowFilter As DataRow In SubscriberFilterMatchDataTable.Rows
-                        objCriteriaCurrent.SetProperty(CStr(RowFilter("Filter Name")), args.SubscriberQueryDataRow(CStr(RowFilter("Column Name"))), "=")
+                        objCriteriaCurrent.SetProperty(CStr(RowFilter("Filter Name")), args.SubscriberQueryDataRow(CStr(RowFilter("Column Name"))), New Object() {"="})
                     Next
                 End If
 
@@ -422,13 +421,13 @@ Partial Public Class BaseReportCriteriaControl
         Return Torvovia.Core.ScheduleProcess.CalcNextDueAndUpdateLastRun(mSysArgs, process, broadcastEvents)
 
     End Function
-    Public Overridable Function LoadCriteriaByID(reportCriteriaControlFilterArgumentID As Guid) As IMethodResult Implements Interfaces.IReportCriteriaControl.LoadCriteriaByID
+    Public Overridable Function LoadCriteriaByID(reportCriteriaControlFilterArgumentID As Guid) As IMethodResult
         Return Nothing
     End Function
-    Public Overridable Function CreateReport() As DevExpress.XtraReports.UI.XtraReport Implements Interfaces.IReportCriteriaControl.CreateReport
+    Public Overridable Function CreateReport() As DevExpress.XtraReports.UI.XtraReport
         Return Nothing
     End Function
-    Public Overridable Function CreateReport(args As IFilterArguments) As XtraReport Implements IReportCriteriaControl.CreateReport
+    Public Overridable Function CreateReport(args As IFilterArguments) As XtraReport
         Return Nothing
     End Function
 

@@ -8,7 +8,7 @@ Partial Public Class ComputerRegistryListControl
     ''' its own. SysArgs must be set, because InitCommon reads ObjectEvents and the current user
     ''' from it.
     ''' </summary>
-    Public Sub Init(ByVal businessObject As Torvovia.Core.ComputerRegistry)
+    Public Overloads Sub Init(ByVal businessObject As Torvovia.Core.ComputerRegistry)
         If businessObject Is Nothing Then Throw New ArgumentNullException("businessObject")
         If businessObject.SysArgs Is Nothing Then Throw New NullReferenceException("SysArgs property of business object is not set")
         Me.BusinessObject = businessObject
@@ -63,7 +63,7 @@ Partial Public Class ComputerRegistryListControl
     ''' A fresh, empty FilterArguments is used on every refresh, so no filter values are sent with
     ''' the fetch.
     ''' </summary>
-    Private Sub ComputerRegistryListControl_FetchGridArguments(sender As Object, gridRefreshArgs As BaseListControl.GridRefreshArguments) Handles Me.FetchGridArguments
+    Private Sub ComputerRegistryListControl_FetchGridArguments(sender As Object, gridRefreshArgs As GridRefreshArguments) Handles Me.FetchGridArguments
         gridRefreshArgs.FilterArgs = New Torvovia.Core.ComputerRegistry.FilterArguments()
     End Sub
 

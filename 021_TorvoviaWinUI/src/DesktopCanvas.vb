@@ -103,7 +103,7 @@ Public Class DesktopCanvas
           Exit Sub
       End Select
 
-      ms = Util.StringToStream(oLayout.Layout)
+      ms = Core.Util.StringToStream(oLayout.Layout)
 
       ' The stream is rewound so that RestoreFromStream reads from the start.
       ms.Position = 0
@@ -222,7 +222,7 @@ Public Class DesktopCanvas
             Case "StatisticBaseFilter"
               If TypeOf Values Is Integer Then
 
-                Dim sBaseFilter As New StatisticBaseFilter()
+                Dim sBaseFilter As New StatisticBaseFilter(mSysArgs)
                 If sBaseFilter.OpenRecord(CInt(Values)).Result = IMethodResult.MethodResultStatus.Success Then
 
                   StatisticChanged(sBaseFilter.StatisticId)
@@ -232,7 +232,7 @@ Public Class DesktopCanvas
             Case "StatisticFilter"
               If TypeOf Values Is Integer Then
 
-                Dim sFilter As New StatisticFilter()
+                Dim sFilter As New StatisticFilter(mSysArgs)
                 If sFilter.OpenRecord(CInt(Values)).Result = IMethodResult.MethodResultStatus.Success Then
 
                   StatisticChanged(sFilter.StatisticId)
@@ -395,7 +395,7 @@ Public Class DesktopCanvas
         oLayout.AppUserId = mSysArgs.AppUserId
         ms = New MemoryStream
         DockManager1.SaveToStream(ms)
-        oLayout.Layout = Util.StreamToString(ms)
+        oLayout.Layout = Core.Util.StreamToString(ms)
         oResults = oLayout.SaveRecord
         '--Failure case
         If oResults.Result <> IMethodResult.MethodResultStatus.Success Then

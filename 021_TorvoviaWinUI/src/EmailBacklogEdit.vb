@@ -110,13 +110,13 @@ Public Class EmailBacklogEdit : Inherits BaseForms.BaseEditForm
         Me.New(businessObject, Nothing)
     End Sub
 
-    Public Sub New(ByVal sysArgs As ISystemArguments, ByVal listSource As Interfaces.IFormListHelper)
+    Public Sub New(ByVal sysArgs As ISystemArguments, ByVal listSource As IFormListHelper)
         MyBase.New()
         Me.InitializeComponent()
         Me.NewCommon(sysArgs, listSource)
     End Sub
 
-    Public Sub New(ByVal businessObject As EmailBacklog, ByVal listSource As Interfaces.IFormListHelper)
+    Public Sub New(ByVal businessObject As EmailBacklog, ByVal listSource As IFormListHelper)
         MyBase.New()
         Me.InitializeComponent()
         ' Only the SysArgs of businessObject is taken. NewCommon supplies the data object.
@@ -124,7 +124,7 @@ Public Class EmailBacklogEdit : Inherits BaseForms.BaseEditForm
         Me.NewCommon(businessObject.SysArgs, listSource)
     End Sub
 
-    Private Sub NewCommon(ByVal sysArgs As ISystemArguments, ByVal listSource As Interfaces.IFormListHelper)
+    Private Sub NewCommon(ByVal sysArgs As ISystemArguments, ByVal listSource As IFormListHelper)
         'If we really want a base class we need to instantiate it in New here.
         'However we do not do that here, we do it in the calling Forms New, this allows us to pass parameters to the base.
         'So don't add the instantiation here like you would if we want base classes.
@@ -627,9 +627,9 @@ Public Class EmailBacklogEdit : Inherits BaseForms.BaseEditForm
                                 End If
                             End If
 
-                        ' Any Deleting notice for this type closes the form, whatever the key.
+                        ' A RemoveAll notice for this type closes the form, whatever the key.
                         ' FormClosing can still keep it open through CanIMoveOn.
-                        Case Interfaces.IObjectEvents.zalbeRexAction.Deleting
+                        Case Interfaces.IObjectEvents.zalbeRexAction.RemoveAll
                             Me.Close()
                     End Select
             End Select

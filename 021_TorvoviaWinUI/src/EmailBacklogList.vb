@@ -112,7 +112,7 @@ Public Class EmailBacklogList
     End If
   End Sub
 
-  Private Sub EmailBacklogList_ModeChanged(ByVal value As Torvovia.Core.Application.ListFormMode) Handles Me.ModeChanged
+  Private Sub EmailBacklogList_ModeChanged(ByVal value As Application.ListFormMode) Handles Me.ModeChanged
     EmailBacklogListControl1.Mode = Mode
     If value = Application.ListFormMode.SelectMode Then
       Me.Text = "Select " & "Email Backlog"

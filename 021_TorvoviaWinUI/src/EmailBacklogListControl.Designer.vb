@@ -294,7 +294,7 @@ Partial Class EmailBacklogListControl
         Me.Appearance.BackColor = System.Drawing.SystemColors.Control
         Me.Appearance.Options.UseBackColor = True
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.GridLayoutPreserve = Torvovia.WinUI.BaseListControl.GridLayoutPeserveOption.Off
+        Me.GridLayoutPreserve = Torvovia.WinUI.GridLayoutPeserveOption.Off
         Me.Mode = Application.ListFormMode.Normal
         Me.Name = "EmailBacklogListControl"
         Me.Size = New System.Drawing.Size(664, 633)

@@ -22,7 +22,7 @@ Public Class EmailBacklogListControl
     ''' The business object is assigned before InitCommon, so InitCommon does not replace it with a
     ''' new one.
     ''' </summary>
-    Public Sub Init(ByVal businessObject As EmailBacklog)
+    Public Overloads Sub Init(ByVal businessObject As EmailBacklog)
         If businessObject Is Nothing Then Throw New ArgumentNullException("businessObject")
         If businessObject.SysArgs Is Nothing Then Throw New NullReferenceException("SysArgs property of business object is not set")
         Me.BusinessObject = businessObject

@@ -108,7 +108,7 @@ Public Class EmailForm
     Private Sub SaveSettings()
         Try
             ' The current drop-down items are copied into AppUser.MRUSentTo.
-            Dim items = From m As String In Me.TxtToEmail.Properties.Items Select m
+            Dim items = From m In Me.TxtToEmail.Properties.Items Select CStr(m)
             Me.AppUser.MRUSentTo = items.ToList
         Catch ex As Exception
             Me.mSysArgs.ShowErr(Me, ex)

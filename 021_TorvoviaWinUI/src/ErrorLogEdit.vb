@@ -865,8 +865,8 @@ Partial Public Class ErrorLogEdit
 							End If
 							Dim keyToFind As Integer = CInt(Values)
 							If Me.mKeyValue.Equals(keyToFind) Then Me.Close()
-						' Deleted closes the form whatever key it carries.
-						Case IObjectEvents.zalbeRexAction.Deleted
+						' RemoveAll closes the form whatever key it carries.
+						Case IObjectEvents.zalbeRexAction.RemoveAll
 							Me.Close()
 						Case Else
 					End Select

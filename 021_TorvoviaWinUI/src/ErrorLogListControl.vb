@@ -148,7 +148,7 @@ Public Class ErrorLogListControl
 
     Private Sub AppUserIdControlLoad()
 
-        ControlLoadsModule.CmbAppUserIdLoad(mSysArgs, CmbAppUserId, addItemIndex.None, DeletedDate)
+        ControlLoadsModule.CmbAppUserIdLoad(mSysArgs, CmbAppUserId, Constants.addItemIndex.None, DeletedDate)
 
     End Sub
 
@@ -184,7 +184,7 @@ Public Class ErrorLogListControl
 
         With filterArgs
             ' The time range is applied only when a From date is set.
-            If FromErrorTime <> EmptyDateValue Then .ErrorTimeRangeSet(FromErrorTime, ToErrorTime)
+            If FromErrorTime <> Constants.EmptyDateValue Then .ErrorTimeRangeSet(FromErrorTime, ToErrorTime)
             If Not (AppUserId Is Nothing OrElse AppUserId = 0) Then .AppUserId("=") = AppUserId
             ' Indeterminate adds no Submitted filter, so both submitted and unsubmitted errors are
             ' listed.
@@ -834,7 +834,7 @@ Public Class ErrorLogListControl
             ' When preview text is on, the dedicated report is printed. Otherwise the base grid
             ' printing is used with the arguments above.
             If GridShowPreview Then
-                Dim r As New ErrorLogListReport
+                Dim r As New Torvovia.Reporting.ErrorLogReport(mSysArgs, "Error Log List")
                 'Set report datasource to filtered data for print and/or export
                 r.DataSource = GetFilteredData()
                 ' A Nothing data source stops printing with a message.

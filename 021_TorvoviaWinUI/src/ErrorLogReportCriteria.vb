@@ -366,7 +366,7 @@ Public Class ErrorLogReportCriteria
     End Function
 
 
-    Protected Friend Overrides Property objObjectEvents() As Torvovia.Interfaces.IObjectEvents
+    Protected Friend Shadows Property objObjectEvents() As Torvovia.Interfaces.IObjectEvents
         Get
             Return MyBase.objObjectEvents
         End Get

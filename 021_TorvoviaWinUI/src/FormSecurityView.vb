@@ -203,6 +203,37 @@ Public Class FormSecurityView
         End Try
 
     End Sub
+
+    ''' <summary>
+    ''' Adds the tree node of one object under parentNode (a top node when Nothing), tagged with
+    ''' its ObjectSecurityNode: the security id found for assembly, form, name, key and inheriting
+    ''' name, the text shown, and the Disabled/Hidden state stored for the selected group.
+    ''' </summary>
+    Private Function NodeAdd(ByVal myObject As Object, ByVal myText As String, ByVal myName As String, ByVal parentNode As TreeListNode, ByVal myKeyName As String, ByVal inheritingName As String) As TreeListNode
+        Dim securityNode As New ObjectSecurityNode
+        Dim swDisabled As Boolean
+        Dim swHidden As Boolean
+        With securityNode
+            .AssemblyName = mszCallingAssemblyName
+            .ParentName = mszParentName
+            .ParentTypeName = mszParentTypeName
+            .ChildName = myName
+            .ChildTypeName = myObject.GetType.ToString
+            .KeyName = myKeyName
+            .InheritingName = inheritingName
+            .ObjectSecurityId = SecurityStore.GetObjectSecurityIdForAssemblyParentAndChild(mszCallingAssemblyName, mszParentName, myName, myKeyName, inheritingName)
+            If ObjectSecurityGroupId <> 0 AndAlso .ObjectSecurityId <> 0 Then
+                swDisabled = SecurityStore.SecurityGroupRecordExistsForPropertyName(ObjectSecurityGroupId, .ObjectSecurityId, "Disabled")
+                swHidden = SecurityStore.SecurityGroupRecordExistsForPropertyName(ObjectSecurityGroupId, .ObjectSecurityId, "Hidden")
+                If swDisabled Or swHidden Then .ObjectSecurityGroupId = ObjectSecurityGroupId
+            End If
+        End With
+        ' The value order follows TreeNodeColumnIndex.
+        Dim newNode As TreeListNode = TrVwMain.AppendNode(New Object() {securityNode.ObjectSecurityId, myText, swDisabled, swHidden}, parentNode)
+        newNode.Tag = securityNode
+        NodeStateRefresh(newNode)
+        Return newNode
+    End Function
     ''' <summary>
     ''' Rebuilds the whole tree from the inspected form. Store objects are loaded before the group's
     ''' security so the group load can overwrite state. Nodes are then added in a fixed order: the

@@ -7,6 +7,7 @@ Public Class GridRefreshArguments
     ''' </summary>
     Public PreserveGridLayout As Boolean = True
     Public FilterArgs As IFilterArguments
+    Public DapperFilterArgs As IDapperFilterArguments
     Public SelectedKeyValueToSet As Object
     Public ex As Exception
     Public Argument As Object

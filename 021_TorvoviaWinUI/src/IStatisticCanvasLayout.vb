@@ -7,7 +7,7 @@ Imports Torvovia.Interfaces
 Public Interface IStatisticCanvasLayout
 	''' <summary>
 	''' Saved canvas layout for a user. Layout is a string, and AppUserId links it to an
-	''' IAppUser.
+	''' IRadUser.
 	''' </summary>
 	ReadOnly Property UniqueDescription As String
 	ReadOnly Property FindMember As String
@@ -29,7 +29,7 @@ Public Interface IStatisticCanvasLayout
 
 	Property Layout As String
 	Property AppUserId As Integer
-	ReadOnly Property AppUser As IAppUser
+	ReadOnly Property AppUser As IRadUser
 	ReadOnly Property CreatedDateTime As DateTime
 	Property ConcurTimeStamp As Byte()
 

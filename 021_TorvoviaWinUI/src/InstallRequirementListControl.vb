@@ -75,7 +75,7 @@ Partial Public Class InstallRequirementListControl
         AutoRefreshOnFilterChanged = originalAutorefreshOnFilterChanged
     End Sub
 
-    Private Sub InstallRequirementListControl_FetchGridArguments(sender As Object, gridRefreshArgs As BaseListControl.GridRefreshArguments) Handles Me.FetchGridArguments
+    Private Sub InstallRequirementListControl_FetchGridArguments(sender As Object, gridRefreshArgs As GridRefreshArguments) Handles Me.FetchGridArguments
         'apply filters to filterargs here
         Dim filterArgs As New InstallRequirement.FilterArguments
         With filterArgs
@@ -140,7 +140,7 @@ Partial Public Class InstallRequirementListControl
                     recId = CInt(e.KeyValues)
                 End If
                 ' Check for form already being open before opening a new one
-                For Each frm In Application.OpenForms
+                For Each frm In System.Windows.Forms.Application.OpenForms
                     ' Open forms are matched by the Name "InstallRequirementEdit", so renaming
                     ' that form stops reuse.
                     If frm.Name = "InstallRequirementEdit" AndAlso frm.IsDisposed = False Then

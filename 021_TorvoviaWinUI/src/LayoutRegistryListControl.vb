@@ -138,7 +138,7 @@ Public Class LayoutRegistryListControl ' MUST inherit from BaseListControl for g
 	''' </summary>
 	''' <param name="sender"></param>
 	''' <param name="gridRefreshArgs"></param>
-	Private Sub LayoutRegistryListControl_FetchGridArguments(sender As Object, gridRefreshArgs As BaseListControl.GridRefreshArguments) Handles Me.FetchGridArguments
+	Private Sub LayoutRegistryListControl_FetchGridArguments(sender As Object, gridRefreshArgs As GridRefreshArguments) Handles Me.FetchGridArguments
 		
 		Dim filterArgs As New Torvovia.Core.LayoutRegistry.FilterArguments
 		

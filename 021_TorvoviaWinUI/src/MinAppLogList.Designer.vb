@@ -90,7 +90,7 @@ Partial Class MinAppLogList
         Me.AppLogListControl1.EnableAutoDataLoading = True
         Me.AppLogListControl1.FilterGroupText = "List Filters"
         Me.AppLogListControl1.GridEditable = False
-        Me.AppLogListControl1.GridEditAddMethod = Torvovia.WinUI.BaseDapperListControl.GridEditAddMethodIndex.NewGridRow
+        Me.AppLogListControl1.GridEditAddMethod = Torvovia.WinUI.BaseListControl.GridEditAddMethodIndex.NewGridRow
         Me.AppLogListControl1.GridLayoutKey = Nothing
         Me.AppLogListControl1.GridUpdateInProgress = False
         Me.AppLogListControl1.IgnoreObjectEvents = False
@@ -111,7 +111,7 @@ Partial Class MinAppLogList
         Me.AppLogListControl1.ToolTip = Nothing
         Me.AppLogListControl1.ToolTipIconType = DevExpress.Utils.ToolTipIconType.None
         Me.AppLogListControl1.ToolTipTitle = Nothing
-        Me.AppLogListControl1.UpdateMethod = Torvovia.WinUI.BaseDapperListControl.UpdateMethodIndex.UserClicksSave
+        Me.AppLogListControl1.UpdateMethod = Torvovia.WinUI.BaseListControl.UpdateMethodIndex.UserClicksSave
         '
         'LabelControl1
         '

@@ -92,7 +92,6 @@ Partial Class MinAppLogListControl
         Me.GroupControlFilters.Controls.Add(Me.LayoutCtrlEdit)
         Me.GroupControlFilters.Size = New System.Drawing.Size(717, 51)
         Me.GroupControlFilters.Controls.SetChildIndex(Me.LayoutCtrlEdit, 0)
-        Me.GroupControlFilters.Controls.SetChildIndex(Me.CheckEditHideDeleted, 0)
         Me.GroupControlFilters.Controls.SetChildIndex(Me.LblCmbAppUserIDCaption, 0)
         Me.GroupControlFilters.Controls.SetChildIndex(Me.CmbAppUserID, 0)
         '

@@ -1,5 +1,6 @@
 Imports DevExpress.XtraEditors
 Imports DevExpress.XtraGrid
+Imports DevExpress.XtraGrid.Columns
 Imports DevExpress.XtraGrid.Views.Base
 Imports DevExpress.XtraGrid.Views.Grid
 Imports DevExpress.XtraPrinting
@@ -191,7 +192,7 @@ Public Class MinAppLogListControl
 #Region "ListControl Overrides"
 
 
-    Private Sub AppLogListControl_FetchGridArguments(sender As Object, gridRefreshArgs As BaseDapperListControl.GridRefreshArguments) Handles Me.FetchGridArguments
+    Private Sub AppLogListControl_FetchGridArguments(sender As Object, gridRefreshArgs As GridRefreshArguments) Handles Me.FetchGridArguments
         Dim dapperFilterArgs As IDapperFilterArguments = Me.BusinessObject.CreateFilterArguments
 
         ' A user condition is added only when a user is chosen. 0 returns every user's entries.
@@ -264,7 +265,7 @@ Public Class MinAppLogListControl
                     lId = CInt(e.KeyValues)
                 End If
 
-                For Each frm In Application.OpenForms
+                For Each frm In System.Windows.Forms.Application.OpenForms
                     ' Open forms are matched by their Name, so only one edit form per Id is shown.
                     If frm.Name = "MinAppLogEdit" AndAlso Not frm.IsDisposed Then
                         editFrm = CType(frm, MinAppLogEdit)

@@ -451,12 +451,12 @@ Public Class MinErrorLogEdit
             If IsDirty Then
                 Result = .SaveRecord()
                 Select Case Result.Result
-                    Case Interfaces.IMethodResult.MethodResultStatus.NoRecord
+                    Case Interfaces.IMethodResult.MethodResultStatus.ValidationFailed
                         mSysArgs.ShowErr(Me, Result)
                         Return False
                     ' On OK the user gets the record in a new form, and this form carries on as if
                     ' the save succeeded: it is marked existing and the method returns True.
-                    Case Interfaces.IMethodResult.MethodResultStatus.ValidationError
+                    Case Interfaces.IMethodResult.MethodResultStatus.ReOpenRequired
                         Dim ans = MessageBoxShow(Result.ErrorMessage & vbNewLine & _
                             "Re-open this record now?", Text, MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
                         If ans = DialogResult.OK Then

@@ -50,7 +50,7 @@ Partial Class MinErrorLogList
         Me.ErrorLogListControl1.EnableAutoDataLoading = True
         Me.ErrorLogListControl1.FilterGroupText = "List Filters"
         Me.ErrorLogListControl1.GridEditable = False
-        Me.ErrorLogListControl1.GridEditAddMethod = Torvovia.WinUI.BaseDapperListControl.GridEditAddMethodIndex.NewGridRow
+        Me.ErrorLogListControl1.GridEditAddMethod = Torvovia.WinUI.BaseListControl.GridEditAddMethodIndex.NewGridRow
         Me.ErrorLogListControl1.GridLayoutKey = Nothing
         Me.ErrorLogListControl1.GridShowPreview = False
         Me.ErrorLogListControl1.GridUpdateInProgress = False
@@ -73,7 +73,7 @@ Partial Class MinErrorLogList
         Me.ErrorLogListControl1.ToolTip = Nothing
         Me.ErrorLogListControl1.ToolTipIconType = DevExpress.Utils.ToolTipIconType.None
         Me.ErrorLogListControl1.ToolTipTitle = Nothing
-        Me.ErrorLogListControl1.UpdateMethod = Torvovia.WinUI.BaseDapperListControl.UpdateMethodIndex.UserClicksSave
+        Me.ErrorLogListControl1.UpdateMethod = Torvovia.WinUI.BaseListControl.UpdateMethodIndex.UserClicksSave
         Me.ErrorLogListControl1.UseThreadedDataLoad = True
         '
         'ChkShowPreviewLines

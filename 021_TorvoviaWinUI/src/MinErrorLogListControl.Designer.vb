@@ -91,7 +91,6 @@ Partial Class MinErrorLogListControl
       Me.GroupControlFilters.Controls.Add(Me.rsDtrErrorTime)
       Me.GroupControlFilters.Controls.Add(Me.LblDtpErrorTimeCaption)
       Me.GroupControlFilters.Size = New System.Drawing.Size(699, 119)
-      Me.GroupControlFilters.Controls.SetChildIndex(Me.CheckEditHideDeleted, 0)
       Me.GroupControlFilters.Controls.SetChildIndex(Me.LblDtpErrorTimeCaption, 0)
       Me.GroupControlFilters.Controls.SetChildIndex(Me.rsDtrErrorTime, 0)
       Me.GroupControlFilters.Controls.SetChildIndex(Me.LblCmbAppUserIdCaption, 0)

@@ -19,7 +19,7 @@ Public Class MinErrorLogListControl
    End Sub
 #End Region
 
-   Public Sub Init(ByVal businessObject As Core.DapperBusinessObjects.ErrorLog)
+   Public Overloads Sub Init(ByVal businessObject As Core.DapperBusinessObjects.ErrorLog)
       If businessObject Is Nothing Then
          Throw New ArgumentNullException("businessObject")
       Else
@@ -770,7 +770,7 @@ Public Class MinErrorLogListControl
          ' print is used.
          If Me.GridShowPreview Then
             'Set report datasource and print
-            Dim erroProjectListReport As New ErrorLogListReport
+            Dim erroProjectListReport As New Torvovia.Reporting.ErrorLogReport(mSysArgs, "Error Log List")
             erroProjectListReport.DataSource = Me.GetFilteredData
             ' Only a null data source is reported as empty, so an empty list still goes to the
             ' print tool.

@@ -9,6 +9,7 @@ Imports DevExpress.XtraTab
 
 Imports Torvovia.Core
 Imports Torvovia.Core.DapperBusinessObjects
+Imports TranslationText = Torvovia.Core.DapperBusinessObjects.TranslationText
 Imports Torvovia.Interfaces
 Imports Torvovia.Interfaces.Constants
 
@@ -466,7 +467,7 @@ Partial Public Class MinTranslationTextEdit
                         ' Choosing OK opens the record in a second form. This form then continues
                         ' into the success steps below, while Cancel returns False.
                         If dlgRes = Windows.Forms.DialogResult.OK Then
-                            Dim frmCount As New TranslationTextEdit(mSysArgs)
+                            Dim frmCount As New MinTranslationTextEdit(mSysArgs)
                             frmCount.OpenForm(CType(Me.Id, Integer))
 
                             frmCount.Text = "Re-opened: " & frmCount.Text

@@ -46,7 +46,7 @@ Partial Class MinTranslationTextList
         Me.TranslationTextListControl1.EnableAutoDataLoading = True
         Me.TranslationTextListControl1.FilterGroupText = "List Filters"
         Me.TranslationTextListControl1.GridEditable = True
-        Me.TranslationTextListControl1.GridEditAddMethod = Torvovia.WinUI.BaseDapperListControl.GridEditAddMethodIndex.NewGridRow
+        Me.TranslationTextListControl1.GridEditAddMethod = Torvovia.WinUI.BaseListControl.GridEditAddMethodIndex.NewGridRow
         Me.TranslationTextListControl1.GridLayoutKey = Nothing
         Me.TranslationTextListControl1.GridUpdateInProgress = False
         Me.TranslationTextListControl1.IgnoreObjectEvents = False
@@ -66,7 +66,7 @@ Partial Class MinTranslationTextList
         Me.TranslationTextListControl1.ToolTip = Nothing
         Me.TranslationTextListControl1.ToolTipIconType = CType(0, DevExpress.Utils.ToolTipIconType)
         Me.TranslationTextListControl1.ToolTipTitle = Nothing
-        Me.TranslationTextListControl1.UpdateMethod = Torvovia.WinUI.BaseDapperListControl.UpdateMethodIndex.UserClicksSave
+        Me.TranslationTextListControl1.UpdateMethod = Torvovia.WinUI.BaseListControl.UpdateMethodIndex.UserClicksSave
         '
         'TranslationTextList
         '

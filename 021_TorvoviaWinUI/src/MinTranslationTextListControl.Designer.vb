@@ -121,7 +121,6 @@
         Me.GroupControlFilters.Size = New System.Drawing.Size(961, 81)
         Me.GroupControlFilters.Controls.SetChildIndex(Me.LblCmbTranslationTypeIDCaption, 0)
         Me.GroupControlFilters.Controls.SetChildIndex(Me.CmbTranslationTypeID, 0)
-        Me.GroupControlFilters.Controls.SetChildIndex(Me.CheckEditHideDeleted, 0)
         '
         'CheckEditHideDeleted
         '

@@ -22,7 +22,7 @@ Public Class MinTranslationTextListControl
     Inherits BaseDapperListControl
 
 
-    Public Sub Init(ByVal businessObject As TranslationText)
+    Public Overloads Sub Init(ByVal businessObject As TranslationText)
         If IsNothing(businessObject) Then Throw New ArgumentNullException(NameOf(businessObject))
         If IsNothing(businessObject.SysArgs) Then Throw New NullReferenceException("SysArgs property of business object is not set")
         ' Sets the business object before InitCommon, so InitCommon keeps it and does not create
@@ -317,7 +317,7 @@ Public Class MinTranslationTextListControl
             Dim results As List(Of IValidateRecordResult) = BusinessObject.ValidateRecord()
 
             'Now check if the list will be unique
-            If Not BusinessObject.ListIsUnique(CType(DataSource, IEnumerable).OfType(Of IDapperQueryModel)(), queryModel) Then
+            If Not BusinessObject.ListIsUnique(CType(GridDatasource, IEnumerable).OfType(Of IDapperQueryModel)(), queryModel) Then
                 ' The duplicate error is tied to the ID field. Because that column is not
                 ' editable, the message usually ends up in the row error text instead of on a
                 ' cell.
@@ -530,7 +530,7 @@ Public Class MinTranslationTextListControl
             If GridUpdateInProgress Then Exit Sub 'Grid is busy exit function
             If ObjectType = "TranslationText" Then
                 Select Case Action
-                    Case IObjectEvents.zalbeRexAction.Added, IObjectEvents.zalbeRexAction.CacheCommit
+                    Case IObjectEvents.zalbeRexAction.Added, IObjectEvents.zalbeRexAction.Modified
                         'A child object must have been added so refresh the list
                         If GridEditable Then Exit Sub
 
@@ -548,7 +548,7 @@ Public Class MinTranslationTextListControl
                             .SelectRow(rw)
                         End With
 
-                    Case IObjectEvents.zalbeRexAction.Updated
+                    Case IObjectEvents.zalbeRexAction.RemoveAll
                         'A related enquiry has been updated so refresh all data bound to it
                         CheckForChangesAndRefreshData()
                 End Select

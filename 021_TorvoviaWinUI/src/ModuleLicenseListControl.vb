@@ -134,7 +134,7 @@ Public Class ModuleLicenseListControl
 
 #Region " Fetch Data "
 
-    Private Sub ModuleLicenseListControl_FetchGridArguments(sender As Object, gridRefreshArgs As BaseListControl.GridRefreshArguments) Handles Me.FetchGridArguments
+    Private Sub ModuleLicenseListControl_FetchGridArguments(sender As Object, gridRefreshArgs As GridRefreshArguments) Handles Me.FetchGridArguments
 
         'Here we are asking the BaseListControl if the user wants to see deleted records on screen.
         'If deleted records are to be shown, the wgv will return ALL records, else
@@ -203,7 +203,7 @@ Public Class ModuleLicenseListControl
         Dim idToFind As Int32
 
         Try
-            Dim fDefaults As New List(Of Torvovia.Core.DefaultValue)
+            Dim fDefaults As New List(Of DefaultValue)
 
             ' No key values means a new record; idToFind stays 0 for OpenForm.
             If e.KeyValues Is Nothing Then

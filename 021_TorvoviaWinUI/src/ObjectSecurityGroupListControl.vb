@@ -102,7 +102,7 @@ Public Class ObjectSecurityGroupListControl
 #End Region
 
 #Region "RefreshData"
-    Private Sub ObjectSecurityGroupListControl_FetchGridArguments(sender As Object, gridRefreshArgs As BaseListControl.GridRefreshArguments) Handles MyBase.FetchGridArguments
+    Private Sub ObjectSecurityGroupListControl_FetchGridArguments(sender As Object, gridRefreshArgs As GridRefreshArguments) Handles MyBase.FetchGridArguments
         Dim filterArgs = New ObjectSecurityGroup.FilterArguments()
         With filterArgs
             ' The deleted-date lower bound is added only while deleted rows are shown.
@@ -616,7 +616,7 @@ Public Class ObjectSecurityGroupListControl
                 Dim destinationSecurityGroupId As Integer = CInt(Message)
                 ' The source is the row focused when the reply arrives, not when the button was
                 ' clicked.
-                CopyItemsToAnotherGroup(CInt(GetCurrentId()), destinationSecurityGroupId)
+                CopyItemsToAnotherGroup(CInt(GetSelectedKeyValue()), destinationSecurityGroupId)
             End If
         Catch ex As Exception
             mSysArgs.ShowErr(Me, Me.GetType().Name & " ." & System.Reflection.MethodInfo.GetCurrentMethod().Name, ex)
@@ -690,7 +690,7 @@ Public Class ObjectSecurityGroupListControl
             listForm.SelectMessageId = CopyDestinationSecurityGroupMessageId
             ' The current group is removed from the choices, so it cannot be picked as its own
             ' destination.
-            listForm.ObjectSecurityGroupListControl1.ExcludeSecurityGroupId = CInt(GetCurrentId())
+            listForm.ObjectSecurityGroupListControl1.ExcludeSecurityGroupId = CInt(GetSelectedKeyValue())
             listForm.OpenForm()
         Catch ex As Exception
             mSysArgs.ShowErr(Me, ex)

@@ -212,8 +212,8 @@ Partial Class ObjectSecurityListControl
         Me.Appearance.BackColor = System.Drawing.SystemColors.Control
         Me.Appearance.Options.UseBackColor = True
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.GridLayoutPreserve = Torvovia.Interfaces.GridLayoutPeserveOption.Off
-        Me.Mode = Torvovia.Interfaces.Application.ListFormMode.Normal
+        Me.GridLayoutPreserve = Torvovia.WinUI.GridLayoutPeserveOption.Off
+        Me.Mode = Torvovia.WinUI.Application.ListFormMode.Normal
         Me.Name = "ObjectSecurityListControl"
         Me.Size = New System.Drawing.Size(486, 377)
         CType(Me.riDateEditNoNull.CalendarTimeProperties, System.ComponentModel.ISupportInitialize).EndInit()

@@ -22,7 +22,7 @@ Public Class ObjectSecurityListControl
     ''' Initialises the control and its properties
     ''' </summary>
     ''' <param name="businessObject"></param>
-    Public Sub Init(ByVal businessObject As ObjectSecurity)
+    Public Overloads Sub Init(ByVal businessObject As ObjectSecurity)
         If businessObject Is Nothing Then Throw New ArgumentNullException("businessObject")
         ' Both checks run before any state is stored, so a failed Init leaves the control
         ' unchanged.
@@ -96,7 +96,7 @@ Public Class ObjectSecurityListControl
         Me.AutoRefreshOnFilterChanged = autoRefresh
     End Sub
 
-    Private Sub ObjectSecurityListControl_FetchGridArguments(sender As Object, gridRefreshArgs As BaseListControl.GridRefreshArguments) Handles MyBase.FetchGridArguments
+    Private Sub ObjectSecurityListControl_FetchGridArguments(sender As Object, gridRefreshArgs As GridRefreshArguments) Handles MyBase.FetchGridArguments
         Dim filterArgs As New ObjectSecurity.FilterArguments
 
         gridRefreshArgs.FilterArgs = filterArgs

@@ -82,7 +82,7 @@ Public Class ObjectSecurityMapEdit
   Private Sub ObjectSecurityMapEdit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
     Try
       ' If the icon fails to load, the error is ignored and the default icon stays.
-      Me.Icon = System.Drawing.Icon.FromHandle(CType(ObjectImageManager.LoadObjectImage(GetType(ObjectSecurityMap).Name), Drawing.Bitmap).GetHicon)
+      Me.Icon = System.Drawing.Icon.FromHandle(CType(ObjectImageManager.LoadObjectImage(GetType(ObjectSecurityMap).Name), System.Drawing.Bitmap).GetHicon)
     Catch ex As Exception
     End Try
   End Sub

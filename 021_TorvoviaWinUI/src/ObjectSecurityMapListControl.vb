@@ -3,7 +3,6 @@ Imports DevExpress.XtraGrid.Columns
 Imports DevExpress.XtraGrid.Views.Base
 Imports DevExpress.XtraGrid.Views.Grid
 Imports DevExpress.XtraEditors
-Imports System.Windows.Forms
 Imports DevExpress.XtraGrid
 Imports Torvovia.Core
 

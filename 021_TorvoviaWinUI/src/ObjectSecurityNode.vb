@@ -13,7 +13,7 @@ Public Class ObjectSecurityNode
 
     Public ChildTypeName As String
 
-    Public Property KeyName As String
+    Public Property KeyName As String Implements Torvovia.Interfaces.IObjectSecurityNode.KeyName
     Public Property OriginalStateVisible As Boolean
     Public OriginalStateEnabled As Boolean
 

@@ -40,7 +40,7 @@ Partial Class OutputSubscriptionEdit
         Me.PanelControl1 = New DevExpress.XtraEditors.PanelControl()
         Me.LabelControlDataFormat = New DevExpress.XtraEditors.LabelControl()
         Me.PanelControlDataCustomCriteria = New DevExpress.XtraEditors.PanelControl()
-        Me.GenericReportCriteriaControl1 = New Torvovia.WinUI.GenericReportCriteriaControl()
+        Me.GenericReportCriteriaControl1 = New Torvovia.WinUI.rsBaseGenericUserControlContainer()
         Me.RadioGroupDataMethod = New DevExpress.XtraEditors.RadioGroup()
         Me.CmbReportCriteriaControlFilterArgumentID = New DevExpress.XtraEditors.LookUpEdit()
         Me.XtraTabPageSendTo = New DevExpress.XtraTab.XtraTabPage()
@@ -889,7 +889,7 @@ Partial Class OutputSubscriptionEdit
     Friend WithEvents XtraTabPageInfo As DevExpress.XtraTab.XtraTabPage
     Friend WithEvents PanelControl2 As DevExpress.XtraEditors.PanelControl
     Friend WithEvents LabelControlDataFormat As DevExpress.XtraEditors.LabelControl
-    Friend WithEvents GenericReportCriteriaControl1 As GenericReportCriteriaControl
+    Friend WithEvents GenericReportCriteriaControl1 As rsBaseGenericUserControlContainer
     Friend WithEvents XtraTabControlSendTo As DevExpress.XtraTab.XtraTabControl
     Friend WithEvents XtraTabPageSendToEmail As DevExpress.XtraTab.XtraTabPage
     Friend WithEvents XtraTabPageSendToWindowsShare As DevExpress.XtraTab.XtraTabPage

@@ -362,12 +362,12 @@ Public Class OutputSubscriptionListControl
         Dim mFilterArgs As New OutputSubscription.FilterArguments
 
         With mFilterArgs
-            If SubscriptionId <> 0 Then .SubscriptionId.Add("=", SubscriptionId)
-            If DeliveryMethodId <> 0 Then .DeliveryMethodId.Add("=", DeliveryMethodId)
-            If DeliveryFormatId <> 0 Then .DeliveryFormatId.Add("=", DeliveryFormatId)
-            If DeliveryStatusId <> 0 Then .DeliveryStatusId.Add("=", DeliveryStatusId)
+            If SubscriptionId <> 0 Then .SubscriptionId("=") = SubscriptionId
+            If DeliveryMethodId <> 0 Then .DeliveryMethodId("=") = DeliveryMethodId
+            If DeliveryFormatId <> 0 Then .DeliveryFormatId("=") = DeliveryFormatId
+            If DeliveryStatusId <> 0 Then .DeliveryStatusId("=") = DeliveryStatusId
             ' The DeletedDate argument is added only when deleted records are shown.
-            If Not HideDeleted Then .DeletedDate.Add(">=", DeletedDate)
+            If Not HideDeleted Then .DeletedDate(">=") = DeletedDate
         End With
 
         gridRefreshArgs.FilterArgs = mFilterArgs
@@ -998,7 +998,7 @@ Public Class OutputSubscriptionListControl
 
                 ' An edit form already open for the same record is brought forward instead of
                 ' opening a second copy.
-                For Each mForm As Form In Application.OpenForms
+                For Each mForm As Form In System.Windows.Forms.Application.OpenForms
                     If mForm.Name = "OutputSubscriptionEdit" Then
                         If Not mForm.IsDisposed Then
 

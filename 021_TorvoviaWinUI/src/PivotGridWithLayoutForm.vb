@@ -1,5 +1,4 @@
 Imports Torvovia.WinUI.Controls
-Imports Torvovia.WinUI.Interfaces
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
 Imports DevExpress.Utils
@@ -514,6 +513,15 @@ Public Class PivotGridWithLayoutForm
         mUIUpdateCount -= 1
         If mUIUpdateCount < 0 Then mUIUpdateCount = 0
     End Sub
+
+    ''' <summary>
+    ''' True while BeginUIUpdate calls are not yet matched by EndUIUpdate.
+    ''' </summary>
+    Public ReadOnly Property IsInitializing As Boolean
+        Get
+            Return mUIUpdateCount > 0
+        End Get
+    End Property
     ReadOnly Property IsUIUpdateSuspended As Boolean
         Get
             Return mUIUpdateCount > 0
@@ -540,7 +548,7 @@ Public Class PivotGridWithLayoutForm
     ''' </summary>
     Private Sub LoadLayoutListContorl(ByVal preserveSelection As Boolean)
         Dim preSelectedID As Integer = SelectedLayoutID
-        CmbLayoutRegistryIdLoad(mSysArgs, RiLayoutLookup, LayoutBranch, LayoutKey, addItemIndex.Blank)
+        ControlLoadsModule.CmbLayoutRegistryIdLoad(mSysArgs, RiLayoutLookup, LayoutBranch, LayoutKey, addItemIndex.Blank)
         If preserveSelection Then
             BeginUIUpdate()
             SelectedLayoutID = preSelectedID

@@ -73,11 +73,11 @@ Public Class PivotReport
     End Function
 
     Public Shared Sub ShowPivotReportList()
-        ShowPivotReportList(BaseBusinessClass.SysArgsCommon)
+        ShowPivotReportList(Core.BaseBusinessClass.SysArgsCommon)
     End Sub
 
     ''' <summary>
-    ''' The overloads without sysArgs use BaseBusinessClass.SysArgsCommon.
+    ''' The overloads without sysArgs use Core.BaseBusinessClass.SysArgsCommon.
     ''' </summary>
     Public Shared Sub ShowPivotReportList(sysArgs As ISystemArguments)
         Dim frmReportList As New PivotReportingTemplateList(sysArgs)
@@ -85,7 +85,7 @@ Public Class PivotReport
     End Sub
 
     Public Shared Sub ShowPivotReport(reportTemplateID As Integer)
-        ShowPivotReport(BaseBusinessClass.SysArgsCommon, reportTemplateID)
+        ShowPivotReport(Core.BaseBusinessClass.SysArgsCommon, reportTemplateID)
     End Sub
 
     Public Shared Sub ShowPivotReport(sysArgs As ISystemArguments, reportTemplateID As Integer)

@@ -1322,7 +1322,7 @@ Public Class PivotReportingTemplateEdit
                 ' default pivot command timeout.
                 Dim Command As DbCommand = CType(mSysArgs, IDalvaVanbase).Db.GetSqlStringCommand(sSql)
                 Command.CommandTimeout = PivotReport.CommandTimeoutDefault
-                Me.ReportTemplateControl.SetDataSource(ExecuteDataTable(mSysArgs, Nothing, Command))
+                Me.ReportTemplateControl.SetDataSource(Core.Util.ExecuteDataTable(mSysArgs, Nothing, Command))
             End If
 
         Catch ex As Exception

@@ -458,7 +458,7 @@ Partial Public Class PurgeTableEdit
             If .HasChanges = True Then
                 result = .SaveRecord()
                 Select Case result.Result
-                    Case IMethodResult.MethodResultStatus.Conflict
+                    Case IMethodResult.MethodResultStatus.ValidationFailed
                         'This record was changed by someone else.
                         mSysArgs.ShowErr(Me, result) 'This record was changed by someone else.
                         Return False

@@ -15,7 +15,7 @@ Public Class PurgeTableListControl
     ''' Requires a business object with SysArgs set. It becomes this list's data object before
     ''' InitCommon runs.
     ''' </summary>
-    Public Sub Init(businessObject As Core.PurgeTable)
+    Public Overloads Sub Init(businessObject As Core.PurgeTable)
         If businessObject Is Nothing Then
             Throw New ArgumentNullException("businessObject")
         Else
@@ -137,7 +137,7 @@ System.ComponentModel.DesignerSerializationVisibility(Global.System.ComponentMod
         AutoRefreshOnFilterChanged = initRefreshOnFilterChanged
     End Sub
 
-    Private Sub PurgeTableListControl_FetchGridArguments(ByVal sender As Object, ByVal gridRefreshArgs As BaseListControl.GridRefreshArguments) Handles MyBase.FetchGridArguments
+    Private Sub PurgeTableListControl_FetchGridArguments(ByVal sender As Object, ByVal gridRefreshArgs As GridRefreshArguments) Handles MyBase.FetchGridArguments
         Dim args As New Core.PurgeTable.FilterArguments()
         With args
             ' Comparing an Integer to Nothing tests for 0, so no type condition is sent when no
@@ -196,7 +196,7 @@ System.ComponentModel.DesignerSerializationVisibility(Global.System.ComponentMod
                 End If
 
                 Dim frmExisting As PurgeTableEdit
-                For Each testForm As Form In Application.OpenForms
+                For Each testForm As Form In System.Windows.Forms.Application.OpenForms
                     ' Open dialogs are found by form Name, so a form named "PurgeTableEdit" must
                     ' be a PurgeTableEdit or the assignment below throws. A matching dialog is
                     ' reused and rebound to this grid instead of a second one being opened.
@@ -226,7 +226,7 @@ System.ComponentModel.DesignerSerializationVisibility(Global.System.ComponentMod
         End Try
     End Sub
 
-    Public Overrides Sub DeleteRecordShow(ByVal sender As Object, ByVal e As BaseListControl.DeleteRecordShowArguments)
+    Public Overrides Sub DeleteRecordShow(ByVal sender As Object, ByVal e As DeleteRecordShowArguments)
         Dim mr As IMethodResult
         Dim recordIDs As List(Of Object)
 

@@ -410,7 +410,7 @@ Public Class BaseReportCriteriaControlV2
                 ' when reportData was present.
                 If Not subData Is Nothing Then
                     For Each subRow In subData.Rows
-                        args.SetProperty(CStr(subRow("Filter Name")), deliveryArgs.SubscriberQueryDataRow(CStr(subRow("Column Name"))), "=")
+                        args.SetProperty(CStr(subRow("Filter Name")), deliveryArgs.SubscriberQueryDataRow(CStr(subRow("Column Name"))), New Object() {"="})
                     Next
                 End If
                 report = Me.CreateReport(args)
@@ -452,7 +452,7 @@ Public Class BaseReportCriteriaControlV2
         Return ScheduleProcess.CalcNextDueAndUpdateLastRun(mSysArgs, process, broadcastEvents)
     End Function
 
-    Public Overridable Function GetCriteriaArguments() As IWelteLix
+    Public Overridable Function GetCriteriaArguments() As IWelteLix Implements IRadProcessObject.GetCriteriaArguments
         Return Nothing
     End Function
 

@@ -48,7 +48,7 @@ Public Class RenreLorSchedule
     ''' <summary>
     ''' Returns False on any logged failure. Errors are logged rather than thrown.
     ''' </summary>
-    Public Function ProcessSendTo(ByVal deliveryArgs As IRadDeliveryArguments) As Boolean
+    Public Function ProcessSendTo(ByVal deliveryArgs As IRadDeliveryArguments) As Boolean Implements IRenreLorSchedule.ProcessSendTo
         Dim methodName As String = "RenreLorSchedule." & MethodBase.GetCurrentMethod.Name
         Dim rpt As XtraReport
 

@@ -33,7 +33,7 @@ Public Class ReportCriteriaControlFilterArgumentListControl
     ''' <summary>
     ''' Initialise the business object and store a pointer to our system arguments
     ''' </summary>
-    Public Sub Init(ByVal businessObject As ReportCriteriaControlFilterArgument)
+    Public Overloads Sub Init(ByVal businessObject As ReportCriteriaControlFilterArgument)
 
         If (businessObject Is Nothing) Then Throw New ArgumentNullException("businessObject")
 
@@ -264,7 +264,7 @@ Public Class ReportCriteriaControlFilterArgumentListControl
                     childID = CType(e.KeyValues, Guid)
                 End If
 
-                For Each frmChild In Application.OpenForms
+                For Each frmChild In System.Windows.Forms.Application.OpenForms
                     If frmChild.Name = "ReportCriteriaControlFilterArgumentEdit" AndAlso Not frmChild.IsDisposed() Then
                         child = CType(frmChild, ReportCriteriaControlFilterArgumentEdit)
                         If CType(child.Id, Guid) = childID Then
@@ -380,7 +380,7 @@ Public Class ReportCriteriaControlFilterArgumentListControl
         End Try
     End Sub
 
-    Public Overrides Sub OnValidateGridRow(view As DevExpress.XtraGrid.Views.Grid.GridView, row As DataRow, e As BaseView.ValidateRowEventArgs)
+    Public Overrides Sub OnValidateGridRow(view As DevExpress.XtraGrid.Views.Grid.GridView, row As DataRow, e As DevExpress.XtraGrid.Views.Base.ValidateRowEventArgs)
 
         Dim mr As IMethodResult
         Dim ve As List(Of IValidateRecordResult)

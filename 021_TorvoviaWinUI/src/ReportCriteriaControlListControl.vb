@@ -94,7 +94,7 @@ Public Class ReportCriteriaControlListControl
 
     End Sub
 
-    Private Sub ReportCriteriaControlListControl_FetchGridArguments(sender As Object, gridRefreshArgs As BaseListControl.GridRefreshArguments) Handles Me.FetchGridArguments
+    Private Sub ReportCriteriaControlListControl_FetchGridArguments(sender As Object, gridRefreshArgs As GridRefreshArguments) Handles Me.FetchGridArguments
         Dim gridArgs As New ReportCriteriaControl.FilterArguments
 
         With gridArgs

@@ -52,7 +52,7 @@ Partial Public Class ReportDesigner
             If reg Is Nothing Then Exit Sub
             Using ms As New System.IO.MemoryStream
                 XrDesignDockManager1.SaveLayoutToStream(ms)
-                reg.XMLValue = Util.StreamToString(ms)
+                reg.XMLValue = Core.Util.StreamToString(ms)
             End Using
             reg.SaveRecord()
         End If
@@ -70,7 +70,7 @@ Partial Public Class ReportDesigner
             ' A newly created record has an empty XMLValue and there is nothing to restore.
             If String.IsNullOrEmpty(reg.XMLValue) Then Exit Sub
 
-            Using s As IO.Stream = Util.StringToStream(reg.XMLValue)
+            Using s As IO.Stream = Core.Util.StringToStream(reg.XMLValue)
                 XrDesignDockManager1.RestoreLayoutFromStream(s)
             End Using
 

@@ -121,7 +121,7 @@ Partial Public Class ReportDesigner
     ''' </summary>
     Public Shared Function LoadLayout(ByVal report As DevExpress.XtraReports.UI.XtraReport, ByVal layout As String) As Boolean
         If Not String.IsNullOrEmpty(layout) Then
-            Using stream As New IO.MemoryStream(Text.Encoding.UTF8.GetBytes(layout))
+            Using stream As New IO.MemoryStream(System.Text.Encoding.UTF8.GetBytes(layout))
                 report.LoadLayoutFromXml(stream, False)
                 Return True
             End Using

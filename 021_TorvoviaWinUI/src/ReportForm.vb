@@ -610,17 +610,17 @@ Public Class ReportForm
     Private Sub LoadCriteriaListControls()
 
         'Load the User combo box (You can change to AppUserOwnerIdLoad)
-        CmbAppUserIdLoad(mSysArgs, CmbAppUserID, Constants.addItemIndex.Blank, Now())
+        ControlLoadsModule.CmbAppUserIdLoad(mSysArgs, CmbAppUserID, Constants.addItemIndex.Blank, Now())
         ' The combos are reset to 0 right after loading. RecordStateRefresh therefore has to
         ' load them before assigning the saved IDs, or those IDs would be overwritten.
         SavedCriteriaAppUserID = 0
 
         'Load the User Owner combo box (You can change to AppUserOwnerIdLoad)
-        CmbAppUserIdLoad(mSysArgs, CmbAppUserOwnerID, Constants.addItemIndex.Blank, Now())
+        ControlLoadsModule.CmbAppUserIdLoad(mSysArgs, CmbAppUserOwnerID, Constants.addItemIndex.Blank, Now())
         SavedCriteriaAppUserOwnerID = 0
 
         'Load the User Group combo box
-        CmbAppUserGroupIdLoad(mSysArgs, CmbAppUserGroupID, Constants.addItemIndex.Blank, Now())
+        ControlLoadsModule.CmbAppUserGroupIdLoad(mSysArgs, CmbAppUserGroupID, Constants.addItemIndex.Blank, Now())
         SavedCriteriaAppUserGroupID = 0
 
         HaveCriteriaListControlsBeenLoaded = True

@@ -11,6 +11,16 @@ Imports DevExpress.Utils
 Public Class ReportMenuControl
     Inherits RsBaseControl
 
+    ''' <summary>
+    ''' NodeType of the report menu rows: report groups (1), their report criteria controls (2) and
+    ''' the criteria saved for them (3).
+    ''' </summary>
+    Private Enum ReportMenuTreeNodeType
+        ReportGroup = 1
+        ReportControl = 2
+        ReportSavedCriteria = 3
+    End Enum
+
     Public Sub New()
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
@@ -270,7 +280,7 @@ Public Class ReportMenuControl
             Using ms As New MemoryStream(CType(row("ReportIcon"), Byte()))
                 ' DirectCast throws if the stored bytes decode to an image that is not a Bitmap.
                 ' GetReportCriteriaNodeImageIndex catches that and reports the error.
-                Dim img = DirectCast(Drawing.Image.FromStream(ms), Bitmap)
+                Dim img = DirectCast(System.Drawing.Image.FromStream(ms), Bitmap)
                 Dim ico As Icon = Icon.FromHandle(img.GetHicon)
                 AddReportImageToCache(oCacheItem, ico)
             End Using
@@ -280,7 +290,7 @@ Public Class ReportMenuControl
 
         If Not IsDBNull(row("ReportIconForSavedCriteria")) Then
             Using ms As New MemoryStream(CType(row("ReportIconForSavedCriteria"), Byte()))
-                Dim img = DirectCast(Drawing.Image.FromStream(ms), Bitmap)
+                Dim img = DirectCast(System.Drawing.Image.FromStream(ms), Bitmap)
                 Dim ico As Icon = Icon.FromHandle(img.GetHicon)
                 AddReportSavedCriteriaImageToCache(oCacheItem, ico)
             End Using

@@ -20,7 +20,7 @@ Imports Torvovia.WinUI.PivotReporting
 ''' or through a criteria control.
 ''' </summary>
 <System.ComponentModel.ToolboxItem(True)>
-Public Class ReportTemplateDisplayControl : Implements Interfaces.IHostGridViewControls : Implements System.ComponentModel.ISupportInitialize
+Public Class ReportTemplateDisplayControl : Implements IHostGridViewControls : Implements System.ComponentModel.ISupportInitialize
 
 #Region "Events"
     <Obsolete("This event is now obsolete, set the global handler in Torvovia.Core.Reporting.Pivot.Util.CustomRequestDataHandler")>
@@ -74,7 +74,7 @@ Public Class ReportTemplateDisplayControl : Implements Interfaces.IHostGridViewC
     Private WithEvents mGridControl As CustomGridControl = New CustomGridControl
     Private mDisplayType As PivotReportingTemplate.DisplayTypeIndex = Nothing
     Private mSysArgs As ISystemArguments
-    Private mActiveControl As Interfaces.IDisplayGrid
+    Private mActiveControl As IDisplayGrid
     Private mInitilizing As Boolean
     Private mBusinessObject As PivotReportingTemplate
     Private mAllowPropertyGridEdit As Boolean = False
@@ -848,7 +848,7 @@ Public Class ReportTemplateDisplayControl : Implements Interfaces.IHostGridViewC
         End Set
     End Property
 
-    Public Property ShowTitle() As Boolean Implements Interfaces.IHostGridViewControls.ShowTitle
+    Public Property ShowTitle() As Boolean Implements IHostGridViewControls.ShowTitle
         Get
             Return Me.TitleContainerPanel.ShowCaption
         End Get
@@ -873,25 +873,25 @@ Public Class ReportTemplateDisplayControl : Implements Interfaces.IHostGridViewC
         End Set
     End Property
 
-    Public ReadOnly Property BarManager() As DevExpress.XtraBars.BarManager Implements Interfaces.IHostGridViewControls.BarManager
+    Public ReadOnly Property BarManager() As DevExpress.XtraBars.BarManager Implements IHostGridViewControls.BarManager
         Get
             Return Me.BarManager1
         End Get
     End Property
 
-    Public ReadOnly Property FilterContainer() As Control Implements Interfaces.IHostGridViewControls.FilterContainer
+    Public ReadOnly Property FilterContainer() As Control Implements IHostGridViewControls.FilterContainer
         Get
             Return Me.NavBarGroupControlContainer1
         End Get
     End Property
 
-    Public ReadOnly Property GridContainer() As Control Implements Interfaces.IHostGridViewControls.GridContainer
+    Public ReadOnly Property GridContainer() As Control Implements IHostGridViewControls.GridContainer
         Get
             Return Me.GridContainerPanel
         End Get
     End Property
 
-    Public Property GridTitleName() As String Implements Interfaces.IHostGridViewControls.GridTitleName
+    Public Property GridTitleName() As String Implements IHostGridViewControls.GridTitleName
         Get
             Return Me.TitleContainerPanel.Text
         End Get
@@ -1120,11 +1120,11 @@ Public Class ReportTemplateDisplayControl : Implements Interfaces.IHostGridViewC
         If String.IsNullOrEmpty(description) Then
             Exit Sub
         End If
-        e.Graph.StringFormat = New BrickStringFormat(Drawing.StringAlignment.Center, Drawing.StringAlignment.Center)
-        e.Graph.Font = New Drawing.Font(Me.Font, Drawing.FontStyle.Bold)
+        e.Graph.StringFormat = New BrickStringFormat(System.Drawing.StringAlignment.Center, System.Drawing.StringAlignment.Center)
+        e.Graph.Font = New System.Drawing.Font(Me.Font, System.Drawing.FontStyle.Bold)
         ' The band spans the page width and is 40 units high. Nothing is drawn without a
         ' filter description.
-        Dim r As New Drawing.RectangleF(0, 0, e.Graph.ClientPageSize.Width, 40)
+        Dim r As New System.Drawing.RectangleF(0, 0, e.Graph.ClientPageSize.Width, 40)
         e.Graph.DrawString("Filtered By : " & description, Color.Black, r, BorderSide.None)
     End Sub
 

@@ -936,8 +936,8 @@ Public Class ScheduleLogEdit
                                 End If
                             End If
 
-                        ' This closes the form whichever record was deleted.
-                        Case IObjectEvents.zalbeRexAction.actionDeleted
+                        ' RemoveAll closes the form, whatever record it names.
+                        Case IObjectEvents.zalbeRexAction.RemoveAll
                             Me.Close()
 
                     End Select

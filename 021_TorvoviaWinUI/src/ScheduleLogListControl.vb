@@ -7,7 +7,6 @@ Imports DevExpress.XtraEditors.Controls
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
 Imports System.Reflection
-Imports System.Windows.Forms
 
 
 Public Class ScheduleLogListControl
@@ -23,7 +22,7 @@ Public Class ScheduleLogListControl
     ''' The business object is set before InitCommon, so InitCommon does not replace it with a
     ''' default ScheduleLog.
     ''' </summary>
-    Public Sub Init(businessObject As ScheduleLog)
+    Public Overloads Sub Init(businessObject As ScheduleLog)
         If businessObject Is Nothing Then Throw New ArgumentNullException("businessObject")
         If businessObject.SysArgs Is Nothing Then Throw New NullReferenceException("SysArgs property of business object is not set")
         Me.BusinessObject = businessObject

@@ -607,32 +607,32 @@ Public Class ScheduleProcessEditControl
 #Region " Misc Procedures "
 
     Public Sub LoadListControls()
-        CmbSubscriptionTypeIdLoad(mSysArgs, CmbSubscriptionTypeId, addItemIndex.SelectItemString, CreatedDateTime)
+        ControlLoadsModule.CmbSubscriptionTypeIdLoad(mSysArgs, CmbSubscriptionTypeId, addItemIndex.SelectItemString, CreatedDateTime)
         SubscriptionTypeId = 0
 
-        CmbScheduleDaysOfWeekIdLoad(mSysArgs, ChkCmbEdSelectedDaysOfWeek, addItemIndex.None, CreatedDateTime)
-        CmbScheduleDaysOfWeekIdLoad(mSysArgs, ChkCmbEdSelectedDaysOfWeek2, addItemIndex.None, CreatedDateTime)
+        ControlLoadsModule.CmbScheduleDaysOfWeekIdLoad(mSysArgs, ChkCmbEdSelectedDaysOfWeek, addItemIndex.None, CreatedDateTime)
+        ControlLoadsModule.CmbScheduleDaysOfWeekIdLoad(mSysArgs, ChkCmbEdSelectedDaysOfWeek2, addItemIndex.None, CreatedDateTime)
         ' Clears only the day-of-week control picked by the current interval, since the setter
         ' goes through SelectedDaysOfWeekControl.
         SelectedDaysOfWeek = String.Empty
 
-        CmbScheduleWeeksOfMonthIdLoad(mSysArgs, ChkCmbEdSelectedWeeksOfMonth, addItemIndex.None, CreatedDateTime)
+        ControlLoadsModule.CmbScheduleWeeksOfMonthIdLoad(mSysArgs, ChkCmbEdSelectedWeeksOfMonth, addItemIndex.None, CreatedDateTime)
         SelectedWeeksOfMonth = String.Empty
 
-        CmbScheduleDaysOfMonthIdLoad(mSysArgs, ChkCmbEdSelectedDaysOfMonth, addItemIndex.None, CreatedDateTime)
+        ControlLoadsModule.CmbScheduleDaysOfMonthIdLoad(mSysArgs, ChkCmbEdSelectedDaysOfMonth, addItemIndex.None, CreatedDateTime)
         SelectedDaysOfMonth = String.Empty
 
-        CmbScheduleMonthsOfYearIdLoad(mSysArgs, ChkCmbEdSelectedMonthsOfYear, addItemIndex.None, CreatedDateTime)
+        ControlLoadsModule.CmbScheduleMonthsOfYearIdLoad(mSysArgs, ChkCmbEdSelectedMonthsOfYear, addItemIndex.None, CreatedDateTime)
         SelectedMonthsOfYear = String.Empty
 
-        CmbScheduleTimeUnitIdLoad(mSysArgs, CmbRepeatTimeUnitId, addItemIndex.None, CreatedDateTime, False)
+        ControlLoadsModule.CmbScheduleTimeUnitIdLoad(mSysArgs, CmbRepeatTimeUnitId, addItemIndex.None, CreatedDateTime, False)
         RepeatTimeUnitId = 1
 
-        CmbScheduleTimeUnitIdLoad(mSysArgs, CmbRepeatDurationTimeUnitId, addItemIndex.None, CreatedDateTime, True)
+        ControlLoadsModule.CmbScheduleTimeUnitIdLoad(mSysArgs, CmbRepeatDurationTimeUnitId, addItemIndex.None, CreatedDateTime, True)
         ' Blank-record defaults only. SetUIData replaces all of these for a loaded record.
         RepeatDurationTimeUnitId = -1
 
-        CmbAppUserIdLoad(mSysArgs, CmbCreatedByAppUserId, addItemIndex.NoneItemString, CreatedDateTime)
+        ControlLoadsModule.CmbAppUserIdLoad(mSysArgs, CmbCreatedByAppUserId, addItemIndex.NoneItemString, CreatedDateTime)
         CreatedByAppUserId = 0
         ' Set last. The setter also refreshes which schedule controls are visible, so a blank
         ' record opens in the One time layout.

@@ -163,7 +163,7 @@ Public Class ScheduleProcessListControl
 #Region "                            Grid Routines                                          "
     '##########################################################################################
 
-    Private Sub ScheduleProcessListControl_FetchGridArguments(sender As Object, gridRefreshArgs As BaseListControl.GridRefreshArguments) Handles Me.FetchGridArguments
+    Private Sub ScheduleProcessListControl_FetchGridArguments(sender As Object, gridRefreshArgs As GridRefreshArguments) Handles Me.FetchGridArguments
         Dim filterArgs As New ScheduleProcess.FilterArguments
 
         With filterArgs
@@ -743,7 +743,7 @@ Public Class ScheduleProcessListControl
                         ' Format date columns
                         Dim dateEdit As New RepositoryItemDateEdit
                         With dateEdit
-                            UIHelper.XtraEditors.DisplayFormatAsDateTime(.DisplayFormat)
+                            UIHelper.XtraEditors.DisplayFormatAsDateTime(.DisplayFormat, Interfaces.Constants.DateAndTimeFormatStringIndex.dateAndHrMin)
                             .NullDate = Interfaces.Constants.EmptyDateValue
                         End With
 

@@ -85,7 +85,7 @@ Partial Public Class SelectFilterValues
         With RangeControl
             .ValueMember = rangeValueMember
             .DisplayMember = rangeDisplayMember
-            .FillControl(True) = rangeDataSource
+            .DataSource(True) = rangeDataSource
         End With
 
         'Copy across the initial values
@@ -221,7 +221,7 @@ Partial Public Class SelectFilterValues
         BusinessObject.SysArgs.ObjectEvents.ObjectChanged(ObjectEventID.ToString, IObjectEvents.zalbeRexAction.ObjectChanged, result)
     End Sub
 
-    Private Sub ListControl_FetchGridArguments(ByVal sender As Object, ByVal gridRefreshArgs As BaseListControl.GridRefreshArguments) Handles ListControl.FetchGridArguments
+    Private Sub ListControl_FetchGridArguments(ByVal sender As Object, ByVal gridRefreshArgs As GridRefreshArguments) Handles ListControl.FetchGridArguments
         If PassedFilterArguments IsNot Nothing Then
             ' The passed parameters are appended to whatever the list already supplies, and this
             ' happens on every refresh.

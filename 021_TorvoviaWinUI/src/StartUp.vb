@@ -392,7 +392,7 @@ Public Class StartUp
     Public Property NewCatalogName() As String
     Public Property DefaultNewCatalogName() As String 'VR6.22 Default new catalog name in p.l. login form
     Public Property ConnectionStringWithoutCatalog() As String 'VBN-2954  connection string that does not have a Catalog=  value.
-    Public Property ClientType() As Interfaces.ISystemArguments.ClientTypeIndex = Interfaces.ISystemArguments.ClientTypeIndex.WinClient ' V5.0.0.6 ' V5.0.0.4
+    Public Property ClientType() As Interfaces.ISystemArguments.ClientTypeIndex = Interfaces.ISystemArguments.ClientTypeIndex.Windows ' V5.0.0.6 ' V5.0.0.4
     Public Property EncryptConnectionString() As Boolean = True ' VBN-2957
     Public Property ShowTranslationSelectionOnLogOnForm() As Boolean = False 'Show translation language select on log on form
     Public Property DefaultTranslationName() As String = "Default" 'Translation language name when blank or Default

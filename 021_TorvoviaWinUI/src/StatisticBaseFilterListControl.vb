@@ -181,7 +181,7 @@ Public Class StatisticBaseFilterListControl
     ''' A value of 0 or Indeterminate adds no criterion. Deleted rows are included only when they
     ''' are not hidden, limited to those deleted on or after DeletedDate.
     ''' </summary>
-    Private Sub StatisticBaseFilterListControl_FetchGridArguments(sender As Object, gridRefreshArgs As BaseListControl.GridRefreshArguments) Handles Me.FetchGridArguments
+    Private Sub StatisticBaseFilterListControl_FetchGridArguments(sender As Object, gridRefreshArgs As GridRefreshArguments) Handles Me.FetchGridArguments
         Dim filterArgs As New Core.StatisticBaseFilter.FilterArguments()
         With filterArgs
             If Me.StatisticId <> 0 Then .StatisticId("=") = Me.StatisticId
@@ -225,7 +225,7 @@ Public Class StatisticBaseFilterListControl
     ''' nothing is deleted until all checks pass. Then all keys are deleted in one call. A single
     ''' key value is wrapped into a one-item list.
     ''' </summary>
-    Public Overrides Sub DeleteRecordShow(ByVal sender As Object, ByVal e As BaseListControl.DeleteRecordShowArguments)
+    Public Overrides Sub DeleteRecordShow(ByVal sender As Object, ByVal e As DeleteRecordShowArguments)
         Const Caption As String = "Delete Statistic Base Filter Record"
         Dim warningMessage As String
         Dim keyValues As List(Of Object) = Nothing
@@ -599,7 +599,7 @@ Public Class StatisticBaseFilterListControl
     ''' only the first key is used. An edit form already open for that ID is restored and brought
     ''' forward instead of opening a second one.
     ''' </summary>
-    Public Overrides Sub EditRecordShow(ByVal sender As Object, ByVal e As BaseListControl.EditRecordShowArguments)
+    Public Overrides Sub EditRecordShow(ByVal sender As Object, ByVal e As EditRecordShowArguments)
         Try
             Dim Id As Integer = 0
             Dim editForm As StatisticBaseFilterEdit
@@ -618,7 +618,7 @@ Public Class StatisticBaseFilterListControl
                 Else
                     Id = CInt(e.KeyValues)
                 End If
-                For Each openForm As Form In Application.OpenForms
+                For Each openForm As Form In System.Windows.Forms.Application.OpenForms
                     If openForm.Name = "StatisticBaseFilterEdit" AndAlso Not openForm.IsDisposed Then
                         editForm = CType(openForm, StatisticBaseFilterEdit)
                         If CInt(editForm.Id) = Id Then
@@ -674,7 +674,7 @@ Public Class StatisticBaseFilterListControl
 
                     ' In an editable grid, every visible column is made read-only here.
                     If GridEditable Then
-                        For Each column As GridColumn In Me.GridView.Columns
+                        For Each column As DevExpress.XtraGrid.Columns.GridColumn In Me.GridView.Columns
                             If column.Visible Then
                                 column.OptionsColumn.AllowEdit = False
                             End If
@@ -695,7 +695,7 @@ Public Class StatisticBaseFilterListControl
                     ' If the focused column was hidden, focus moves to the first visible column
                     ' that accepts focus.
                     If Not .FocusedColumn Is Nothing AndAlso .FocusedColumn.VisibleIndex < 0 Then
-                        For Each col As GridColumn In .VisibleColumns
+                        For Each col As DevExpress.XtraGrid.Columns.GridColumn In .VisibleColumns
                             If col.OptionsColumn.AllowFocus Then
                                 .FocusedColumn = col
                                 Exit For

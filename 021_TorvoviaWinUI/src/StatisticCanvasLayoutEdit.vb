@@ -209,7 +209,7 @@ Public Class StatisticCanvasLayoutEdit
         End Get
     End Property
     Private Sub AppUserIdControlLoad()
-        CmbAppUserIdLoad(mSysArgs, CmbAppUserId, Torvovia.Interfaces.Constants.addItemIndex.Insert, CreatedDateTime)
+        ControlLoadsModule.CmbAppUserIdLoad(mSysArgs, CmbAppUserId, Torvovia.Interfaces.Constants.addItemIndex.Insert, CreatedDateTime)
     End Sub
     Public Property LayoutData As System.String
         Get
@@ -567,7 +567,7 @@ Public Class StatisticCanvasLayoutEdit
                                     Me.Close()
                                 End If
                             End If
-                        Case IObjectEvents.zalbeRexAction.Added
+                        Case IObjectEvents.zalbeRexAction.RemoveAll
                             Me.Close()
                     End Select
 

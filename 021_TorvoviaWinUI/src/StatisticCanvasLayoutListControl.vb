@@ -111,7 +111,7 @@ Partial Public Class StatisticCanvasLayoutListControl
 
     End Sub
 
-    Private Sub StatisticCanvasLayoutListControl_FetchGridArguments(sender As Object, gridRefreshArgs As BaseListControl.GridRefreshArguments) Handles Me.FetchGridArguments
+    Private Sub StatisticCanvasLayoutListControl_FetchGridArguments(sender As Object, gridRefreshArgs As GridRefreshArguments) Handles Me.FetchGridArguments
         Dim filterArgs As New StatisticCanvasLayout.FilterArguments()
         With filterArgs
             If Me.AppUserId <> 0 Then

@@ -1,5 +1,5 @@
 Imports DevExpress.XtraEditors
-Imports Torvovia.Interfaces.IObjectEvents
+Imports zalbeRexAction = Torvovia.Interfaces.IObjectEvents.zalbeRexAction
 Imports Torvovia.Core
 
 Partial Public Class StatisticCanvasLayoutToPanelEdit
@@ -470,10 +470,10 @@ Partial Public Class StatisticCanvasLayoutToPanelEdit
             If .HasChanges Then
                 iResult = .SaveRecord
                 Select Case iResult.Result
-                    Case Interfaces.IMethodResult.MethodResultStatus.ConcurrencyError
+                    Case Interfaces.IMethodResult.MethodResultStatus.ValidationFailed
                         mSysArgs.ShowErr(Me, iResult)
                         Return False
-                    Case Interfaces.IMethodResult.MethodResultStatus.Failed
+                    Case Interfaces.IMethodResult.MethodResultStatus.ReOpenRequired
                         ' On OK a second form is opened on the current Id, and this form then goes
                         ' on through the steps after the Select as it would for Passed.
                         Dim oDialogResult As Windows.Forms.DialogResult = MessageBoxShow(iResult.ErrorMessage & vbNewLine & "Re-open this record now?", Me.Text, MessageBoxButtons.OKCancel, MessageBoxIcon.Question)

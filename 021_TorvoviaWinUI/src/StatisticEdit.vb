@@ -507,7 +507,7 @@ Public Class StatisticEdit
             If .HasChanges Then
                 rslt = .SaveRecord()
                 Select Case rslt.Result
-                    Case IMethodResult.MethodResultStatus.VersionConflict
+                    Case IMethodResult.MethodResultStatus.ValidationFailed
                         mSysArgs.ShowErr(Me, rslt)
                         Return False ' NOTE: Early termination here
                     ' On OK a second StatisticEdit opens on Me.Id, and this method carries on as

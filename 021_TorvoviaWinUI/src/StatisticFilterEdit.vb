@@ -399,9 +399,9 @@ Public Class StatisticFilterEdit
                             Try
                                 .DateTime = value
                             Catch
-                                ' Text that cannot be read as a date falls back to EmptyDateValue
+                                ' Text that cannot be read as a date falls back to Constants.EmptyDateValue
                                 ' rather than failing the load.
-                                .DateTime = EmptyDateValue
+                                .DateTime = Constants.EmptyDateValue
                             End Try
                         End With
                     Case Else
@@ -546,7 +546,7 @@ Public Class StatisticFilterEdit
 
         End With
 
-        ' Tables with a DeletedDate column keep only rows whose DeletedDate equals EmptyDateValue.
+        ' Tables with a DeletedDate column keep only rows whose DeletedDate equals Constants.EmptyDateValue.
         ' Other tables return every row, because the placeholder is replaced with an empty string.
         If bDeletedDateExists Then
             sDeletedDateCriteria = " WHERE (DeletedDate = @DeletedDate) "
@@ -558,7 +558,7 @@ Public Class StatisticFilterEdit
             Try
                 sSql = sSql.Replace("**WHERE**", sDeletedDateCriteria)
                 Dim dbCommand As Common.DbCommand = .GetSqlStringCommand(sSql)
-                If bDeletedDateExists Then .AddInParameter(dbCommand, "DeletedDate", DbType.DateTime, EmptyDateValue)
+                If bDeletedDateExists Then .AddInParameter(dbCommand, "DeletedDate", DbType.DateTime, Constants.EmptyDateValue)
                 Return .ExecuteDataSet(dbCommand).Tables(0)
             Catch ex As Exception
                 Throw ex

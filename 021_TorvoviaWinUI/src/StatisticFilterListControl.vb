@@ -153,7 +153,7 @@ Public Class StatisticFilterListControl
     End Property
 
     Private Sub StatisticBaseFilterIdControlLoad()
-        ControlLoadsModule.CmbStatisticBaseFilterIdLoad(mSysArgs, CmbStatisticBaseFilterId, , DeletedDate)
+        ControlLoadsModule.CmbStatisticBaseFilterIdLoad(mSysArgs, CmbStatisticBaseFilterId, DeletedDate)
     End Sub
 
     <Browsable(False), DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)>
@@ -192,7 +192,7 @@ Public Class StatisticFilterListControl
     End Property
 
     Private Sub FilterOperatorIdControlLoad()
-        ControlLoadsModule.CmbFilterOperatorIdLoad(mSysArgs, CmbFilterOperatorId, , DeletedDate)
+        ControlLoadsModule.CmbFilterOperatorIdLoad(mSysArgs, CmbFilterOperatorId, DeletedDate)
     End Sub
 
     <Browsable(False), DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)>
@@ -231,7 +231,7 @@ Public Class StatisticFilterListControl
     End Property
 
     Private Sub AppUserIdControlLoad()
-        ControlLoadsModule.CmbAppUserIdLoad(mSysArgs, CmbAppUserId, , DeletedDate)
+        ControlLoadsModule.CmbAppUserIdLoad(mSysArgs, CmbAppUserId, DeletedDate)
     End Sub
 
     '' Load the list controls
@@ -254,7 +254,7 @@ Public Class StatisticFilterListControl
     End Sub
 
     '' Prepare grid filters
-    Private Sub StatisticFilterListControl_FetchGridArguments(ByVal sender As Object, ByVal gridRefreshArgs As BaseListControl.GridRefreshArguments) Handles Me.FetchGridArguments
+    Private Sub StatisticFilterListControl_FetchGridArguments(ByVal sender As Object, ByVal gridRefreshArgs As GridRefreshArguments) Handles Me.FetchGridArguments
         ' Only non-zero filters are sent. The deleted-date bound applies only while deleted rows
         ' are shown.
         Dim filterArgs As New StatisticFilter.FilterArguments()
@@ -324,7 +324,7 @@ Public Class StatisticFilterListControl
 
                 ' An edit form already open for this ID is reused and brought forward, rebound to
                 ' this grid, instead of opening a second one.
-                For Each openForm As System.Windows.Forms.Form In Application.OpenForms
+                For Each openForm As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms
                     If openForm.Name = "StatisticFilterEdit" AndAlso Not openForm.IsDisposed Then
                         Dim objForm As StatisticFilterEdit = CType(openForm, StatisticFilterEdit)
                         If CInt(objForm.Id) = id Then
@@ -711,7 +711,7 @@ Public Class StatisticFilterListControl
                                 ifocusedRowHandle = igrid.RowCount - 1
                             End If
                             igrid.SelectRow(ifocusedRowHandle)
-                        Case IObjectEvents.zalbeRexAction.DeletePermanent
+                        Case IObjectEvents.zalbeRexAction.RemoveAll
                             Me.CheckForChangesAndRefreshData()
                     End Select
                 ' Changes to a lookup type reload only the matching filter combo. The grid itself

@@ -126,7 +126,7 @@ Public Class StatisticListControl
     Public Sub LoadListControls()
         Dim mAutoRefresh As Boolean = AutoRefreshOnFilterChanged
         AutoRefreshOnFilterChanged = False
-        CmbStatisticIdLoad(mSysArgs, Me.CmbDrillDownStatisticId, Constants.addItemIndex.All)
+        ControlLoadsModule.CmbStatisticIdLoad(mSysArgs, Me.CmbDrillDownStatisticId, Constants.addItemIndex.All)
         Me.DrillDownStatisticId = 0
         AutoRefreshOnFilterChanged = mAutoRefresh
     End Sub
@@ -134,7 +134,7 @@ Public Class StatisticListControl
     ''' <summary>
     ''' Only a selected, nonzero drill-down id adds a filter. Nothing or 0 lists every record.
     ''' </summary>
-    Private Sub StatisticListControl_FetchGridArguments(ByVal sender As Object, ByVal gridRefreshArgs As BaseListControl.GridRefreshArguments) Handles Me.FetchGridArguments
+    Private Sub StatisticListControl_FetchGridArguments(ByVal sender As Object, ByVal gridRefreshArgs As GridRefreshArguments) Handles Me.FetchGridArguments
         Dim mFilterArgs As New Statistic.FilterArguments
         With mFilterArgs
             If Me.DrillDownStatisticId.HasValue Then
@@ -169,7 +169,7 @@ Public Class StatisticListControl
     ''' With no KeyValues a new record opens with key 0. The current drill-down filter is passed as
     ''' a default; it is Nothing when "All" is selected.
     ''' </summary>
-    Public Overrides Sub EditRecordShow(ByVal sender As Object, ByVal e As BaseListControl.EditRecordShowArguments)
+    Public Overrides Sub EditRecordShow(ByVal sender As Object, ByVal e As EditRecordShowArguments)
         Dim mKeyID As Integer
         Try
             Dim mDefaultValues As New List(Of DefaultValue)
@@ -188,7 +188,7 @@ Public Class StatisticListControl
                 End If
                 ' If a StatisticEdit form already shows this id, it is restored and brought to
                 ' front instead of opening a second one.
-                For Each mForm As Form In Application.OpenForms
+                For Each mForm As Form In System.Windows.Forms.Application.OpenForms
                     If mForm.Name = "StatisticEdit" AndAlso Not mForm.IsDisposed Then
                         Dim mFormEditor As StatisticEdit = CType(mForm, StatisticEdit)
                         If CType(mFormEditor.Id, Integer) = mKeyID Then
@@ -216,7 +216,7 @@ Public Class StatisticListControl
     ''' Confirms once, checks every key with DeleteRecordOK, then deletes all keys in a single call.
     ''' A blocking result or a declined warning exits before anything is deleted.
     ''' </summary>
-    Public Overrides Sub DeleteRecordShow(ByVal sender As Object, ByVal e As BaseListControl.DeleteRecordShowArguments)
+    Public Overrides Sub DeleteRecordShow(ByVal sender As Object, ByVal e As DeleteRecordShowArguments)
 
         Dim mMethodResult As IMethodResult
         Dim mCaption As String = "Delete Statistic Record"
@@ -575,7 +575,7 @@ Public Class StatisticListControl
                         .Columns("Query").Visible = False
 
                         Dim mColumnEditLookUpType As New DevExpress.XtraEditors.Repository.RepositoryItemLookUpEdit
-                        CmbStatisticTypeIdLoad(mSysArgs, mColumnEditLookUpType, Constants.addItemIndex.All, Now)
+                        ControlLoadsModule.CmbStatisticTypeIdLoad(mSysArgs, mColumnEditLookUpType, Constants.addItemIndex.All, Now)
                         .Columns("Type").ColumnEdit = mColumnEditLookUpType
                         ' Set the styles for each grid column
                         If GridEditable Then

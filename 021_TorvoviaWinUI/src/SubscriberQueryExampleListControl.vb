@@ -11,7 +11,7 @@ Public Class SubscriberQueryExampleListControl
     ''' </summary>
     ''' <param name="businessObject">The business object to encapsulate and control the display of</param>
     ''' <remarks></remarks>
-    Public Sub Init(ByVal businessObject As SubscriberQueryExample)
+    Public Overloads Sub Init(ByVal businessObject As SubscriberQueryExample)
         ' Init requires a business object whose SysArgs is set, because InitCommon reads the
         ' event hub, the current user and the server settings from it.
         If businessObject Is Nothing Then _
@@ -63,7 +63,7 @@ Public Class SubscriberQueryExampleListControl
         Me.AutoRefreshOnFilterChanged = bRefresh
     End Sub
 
-    Private Sub SubscriberQueryExampleListControl_FetchGridArguments(ByVal sender As Object, ByVal gridRefreshArgs As BaseListControl.GridRefreshArguments) Handles Me.FetchGridArguments
+    Private Sub SubscriberQueryExampleListControl_FetchGridArguments(ByVal sender As Object, ByVal gridRefreshArgs As GridRefreshArguments) Handles Me.FetchGridArguments
         Dim filterArgs As New SubscriberQueryExample.FilterArguments()
         With filterArgs
             ' The deleted-date filter applies only while deleted rows are shown. Rows deleted
@@ -126,7 +126,7 @@ Public Class SubscriberQueryExampleListControl
                 End If
                 ' If an edit form for the same ID is already open, it is restored and brought
                 ' to the front instead of opening a second copy.
-                For Each frm In Application.OpenForms
+                For Each frm In System.Windows.Forms.Application.OpenForms
                     Dim fr As Form = CType(frm, Form)
                     If fr.Name = "SubscriberQueryExampleEdit" AndAlso Not fr.IsDisposed Then
                         editForm = CType(fr, SubscriberQueryExampleEdit)

@@ -33,7 +33,7 @@ Partial Class SubscriptionEdit
     Me.PanelControl1 = New DevExpress.XtraEditors.PanelControl()
     Me.LabelControlDataFormat = New DevExpress.XtraEditors.LabelControl()
     Me.PanelControlDataCustomCriteria = New DevExpress.XtraEditors.PanelControl()
-    Me.GenericReportCriteriaControl1 = New Torvovia.WinUI.GenericReportCriteriaControl()
+    Me.GenericReportCriteriaControl1 = New Torvovia.WinUI.rsBaseGenericUserControlContainer()
     Me.RadioGroupDataMethod = New DevExpress.XtraEditors.RadioGroup()
     Me.CmbReportCriteriaControlFilterArgumentID = New DevExpress.XtraEditors.LookUpEdit()
     Me.XtraTabPageSendVia = New DevExpress.XtraTab.XtraTabPage()
@@ -648,7 +648,7 @@ Partial Class SubscriptionEdit
   Friend WithEvents PanelControl1 As DevExpress.XtraEditors.PanelControl
   Friend WithEvents LabelControlDataFormat As DevExpress.XtraEditors.LabelControl
   Friend WithEvents PanelControlDataCustomCriteria As DevExpress.XtraEditors.PanelControl
-  Friend WithEvents GenericReportCriteriaControl1 As Torvovia.WinUI.GenericReportCriteriaControl
+  Friend WithEvents GenericReportCriteriaControl1 As Torvovia.WinUI.rsBaseGenericUserControlContainer
   Friend WithEvents RadioGroupDataMethod As DevExpress.XtraEditors.RadioGroup
   Friend WithEvents CmbReportCriteriaControlFilterArgumentID As DevExpress.XtraEditors.LookUpEdit
   Friend WithEvents XtraTabPageGeneral As DevExpress.XtraTab.XtraTabPage

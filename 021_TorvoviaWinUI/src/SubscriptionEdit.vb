@@ -293,17 +293,17 @@ Public Class SubscriptionEdit
       ' Only the fields of the chosen delivery method keep data. The lines above have already
       ' blanked the other methods' fields, so switching methods clears stale values.
       Select Case DeliveryMethodId
-        Case DeliveryMethod.DeliveryMethodIndex.EmailToRecipient
+        Case Torvovia.Interfaces.Constants.DeliveryMethodIndex.EmailToRecipient
           .EmailAddress = EmailAddress
           .SubscriberColumnEmailAddress = SubscriberColumnEmailAddress
-        Case DeliveryMethod.DeliveryMethodIndex.winsharefile
+        Case Torvovia.Interfaces.Constants.DeliveryMethodIndex.winsharefile
           ' An FTP access id of 0 means nothing is chosen, and it is stored as -1.
           If FTPAccessId = 0 Then
             .FTPAccessId = -1
           Else
             .FTPAccessId = FTPAccessId
           End If
-        Case DeliveryMethod.DeliveryMethodIndex.Path
+        Case Torvovia.Interfaces.Constants.DeliveryMethodIndex.Path
           .DeliveryPath = DeliveryPath
       End Select
       .DeliveryFormatId = CInt(FileFormatControl1.FileTypeId)
@@ -391,8 +391,8 @@ Public Class SubscriptionEdit
                 Me.Close()
                 Exit Sub
               End If
-            ' Any Subscription update closes the form, whatever the id.
-            Case IObjectEvents.zalbeRexAction.Updated
+            ' A RemoveAll notice for Subscription closes the form, whatever the id.
+            Case IObjectEvents.zalbeRexAction.RemoveAll
               Me.Close()
           End Select
       End Select
@@ -1030,7 +1030,7 @@ Public Class SubscriptionEdit
         .GridEditable = True
         .ShowDeletedDateControls = True
         .Init(mSysArgs)
-        .ParentKeyColumnName = NameOf(ScheduleProcessListControl.FieldNames.ScheduleProcessId)
+        .ParentKeyColumnName = NameOf(ScheduleLog.FieldNames.ScheduleProcessId)
         mScheduleProcessListControlInitialized = True
       End If
       ' An unsaved subscription (id 0) is given -1 instead of 0. RefreshData is called explicitly
@@ -1067,7 +1067,7 @@ Public Class SubscriptionEdit
       If Not mScheduleLogListControlInitialized Then
         .Init(mSysArgs)
         .MiniVersion = True
-        .ParentKeyColumnName = NameOf(ScheduleLogListControl.FieldNames.ScheduleProcessId)
+        .ParentKeyColumnName = NameOf(ScheduleLog.FieldNames.ScheduleProcessId)
         mScheduleLogListControlInitialized = True
       End If
       ' No selected process (0) is passed on as -1.

@@ -27,7 +27,7 @@ Public Class SubscriptionListControl
 
 #Region " Public Members "
 
-    Public Sub Init(ByVal businessObject As Subscription)
+    Public Overloads Sub Init(ByVal businessObject As Subscription)
 
         ' Both the business object and its SysArgs must be set. Init throws before assigning
         ' anything.
@@ -167,7 +167,7 @@ Public Class SubscriptionListControl
 
 #Region " Private Members "
 
-    Private Sub SubscriptionListControl_FetchGridArguments(ByVal sender As Object, ByVal gridRefreshArgs As BaseListControl.GridRefreshArguments) Handles Me.FetchGridArguments
+    Private Sub SubscriptionListControl_FetchGridArguments(ByVal sender As Object, ByVal gridRefreshArgs As GridRefreshArguments) Handles Me.FetchGridArguments
         Dim argFilter As New Subscription.FilterArguments
 
         With argFilter

@@ -45,7 +45,7 @@ Partial Class SubscriptionWizard
         Me.PanelControlFilterBy = New DevExpress.XtraEditors.PanelControl()
         Me.RadioGroupDataMethod = New DevExpress.XtraEditors.RadioGroup()
         Me.WizardPageCustomReportCriteria = New DevExpress.XtraWizard.WizardPage()
-        Me.GenericReportCriteriaControl1 = New Torvovia.WinUI.GenericReportCriteriaControl()
+        Me.GenericReportCriteriaControl1 = New Torvovia.WinUI.rsBaseGenericUserControlContainer()
         Me.WizardPagePreSavedReportCriteria = New DevExpress.XtraWizard.WizardPage()
         Me.PanelControlPreSavedReportCriteria = New DevExpress.XtraEditors.PanelControl()
         Me.CmbReportCriteriaControlFilterArgumentID = New DevExpress.XtraEditors.LookUpEdit()
@@ -810,7 +810,7 @@ Partial Class SubscriptionWizard
     Friend WithEvents ListBoxControlReports As DevExpress.XtraEditors.ListBoxControl
     Friend WithEvents WizardPageSelectInternalProcess As DevExpress.XtraWizard.WizardPage
     Friend WithEvents ListBoxControlInternalProcess As DevExpress.XtraEditors.ListBoxControl
-    Friend WithEvents GenericReportCriteriaControl1 As GenericReportCriteriaControl
+    Friend WithEvents GenericReportCriteriaControl1 As rsBaseGenericUserControlContainer
     Friend WithEvents rsDirLookUpDeliveryPath As rsDirectoryLookUpControl
     Friend WithEvents LblTxtDeliveryPathCaption As DevExpress.XtraEditors.LabelControl
     Friend WithEvents LabelControl4 As DevExpress.XtraEditors.LabelControl

@@ -1,7 +1,7 @@
 Public Class TranslatableControlListControl
 
 #Region "Initialisation"
-    Public Sub Init(ByVal newBusinessObject As Torvovia.Core.TranslatableControl)
+    Public Overloads Sub Init(ByVal newBusinessObject As Torvovia.Core.TranslatableControl)
         ' The business object must carry SysArgs, because InitCommon uses them for the current
         ' user and error display.
         If newBusinessObject Is Nothing Then Throw New ArgumentNullException("businessObject")
@@ -59,7 +59,7 @@ Public Class TranslatableControlListControl
 
     Private Sub TranslatableControlListControl_FetchGridArguments( _
       ByVal sender As Object, _
-      ByVal gridRefreshArgs As BaseListControl.GridRefreshArguments) _
+      ByVal gridRefreshArgs As GridRefreshArguments) _
       Handles Me.FetchGridArguments
 
         Dim args As New Torvovia.Core.TranslatableControl.FilterArguments
@@ -112,7 +112,7 @@ Public Class TranslatableControlListControl
                 End If
                 ' An edit form already open for this ID is restored and brought forward instead of
                 ' opening a second one. Open forms are matched by form name, then by ID.
-                For Each openForm As Form In Application.OpenForms
+                For Each openForm As Form In System.Windows.Forms.Application.OpenForms
                     If openForm.Name = "TranslatableControlEdit" AndAlso Not openForm.IsDisposed Then
                         Dim frm As TranslatableControlEdit = DirectCast(openForm, TranslatableControlEdit)
                         If CInt(frm.Id) = intId Then

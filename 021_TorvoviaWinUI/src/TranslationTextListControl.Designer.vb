@@ -247,7 +247,7 @@ Partial Class TranslationTextListControl
         Me.Appearance.BackColor = System.Drawing.SystemColors.Control
         Me.Appearance.Options.UseBackColor = True
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.GridLayoutPreserve = Torvovia.WinUI.BaseListControl.GridLayoutPeserveOption.Off
+        Me.GridLayoutPreserve = Torvovia.WinUI.GridLayoutPeserveOption.Off
         Me.Mode = Torvovia.WinUI.Application.ListFormMode.Normal
         Me.Name = "TranslationTextListControl"
         Me.ShowExportButton = False

@@ -142,7 +142,7 @@ Public Class TranslationTextListControl
         Me.AutoRefreshOnFilterChanged = prevAutoRefreshOnFilterChanged
     End Sub
 
-    Private Sub TranslationTextListControl_FetchGridArguments(sender As Object, gridRefreshArgs As BaseListControl.GridRefreshArguments) Handles Me.FetchGridArguments
+    Private Sub TranslationTextListControl_FetchGridArguments(sender As Object, gridRefreshArgs As GridRefreshArguments) Handles Me.FetchGridArguments
         Dim filterArgs As New TranslationText.FilterArguments
         With filterArgs
             ' Type 0 adds no filter, so all types are listed.
@@ -177,14 +177,14 @@ Public Class TranslationTextListControl
     ''' already open for that ID is brought forward instead of opening a second one. For a list of
     ''' keys, only the first is used.
     ''' </summary>
-    Public Overrides Sub EditRecordShow(sender As Object, e As BaseListControl.EditRecordShowArguments)
+    Public Overrides Sub EditRecordShow(sender As Object, e As EditRecordShowArguments)
         Dim keyValue As Integer = 0
-        Dim f As TranslationTextEdit
+        Dim f As MinTranslationTextEdit
         Try
             Dim defaults As New List(Of DefaultValue)
             defaults.Add(New DefaultValue("TranslationTypeId", Me.TranslationTypeId))
             If e.KeyValues Is Nothing Then
-                f = New TranslationTextEdit(mSysArgs)
+                f = New MinTranslationTextEdit(mSysArgs)
                 f.SourceGridView = Me.GridView
 
                 f.OpenForm(keyValue, defaults)
@@ -197,8 +197,8 @@ Public Class TranslationTextListControl
                     keyValue = e.KeyValues
                 End If
                 For Each frm As Form In System.Windows.Forms.Application.OpenForms
-                    If frm.Name = "TranslationTextEdit" AndAlso Not frm.IsDisposed Then
-                        f = CType(frm, TranslationTextEdit)
+                    If frm.Name = "MinTranslationTextEdit" AndAlso Not frm.IsDisposed Then
+                        f = CType(frm, MinTranslationTextEdit)
                         If CInt(f.Id) = keyValue Then
                             With f
                                 .SourceGridView = Me.GridView
@@ -214,7 +214,7 @@ Public Class TranslationTextListControl
                 Next
 
 
-                f = New TranslationTextEdit(mSysArgs)
+                f = New MinTranslationTextEdit(mSysArgs)
                 f.SourceGridView = Me.GridView
                 f.OpenForm(keyValue, defaults)
             End If

@@ -58,7 +58,7 @@ Public Class TranslationTypeList
     ''' Passes 0 as the fallback value for the selected key.
     ''' </summary>
     Public Function GetSelectedID() As Integer
-        Return Nz(Of Integer)(TranslationTypeListControl1.GetSelectedKeyValue, 0)
+        Return Core.Data.Nz(Of Integer)(TranslationTypeListControl1.GetSelectedKeyValue, 0)
     End Function
 
     Public Function OpenFormForSelectDialog() As System.Windows.Forms.DialogResult

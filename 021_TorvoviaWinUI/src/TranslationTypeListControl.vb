@@ -18,7 +18,7 @@ Public Class TranslationTypeListControl
         InitializeComponent()
     End Sub
 
-    Public Sub Init(businessObj As TranslationType)
+    Public Overloads Sub Init(businessObj As TranslationType)
         ' Both the object and its SysArgs are required, because InitCommon reads the current user
         ' and the error display from SysArgs.
         If businessObj Is Nothing Then Throw New ArgumentNullException("businessObject")
@@ -129,7 +129,7 @@ Public Class TranslationTypeListControl
 
                 ' An edit form already open for the same ID is brought forward instead of opening
                 ' a second copy. Forms are matched by Name, then Id.
-                For Each frm As Form In Application.OpenForms
+                For Each frm As Form In System.Windows.Forms.Application.OpenForms
                     If frm.Name = "TranslationTypeEdit" AndAlso Not frm.IsDisposed Then
                         Dim winTranslationTypeEdit = CType(frm, TranslationTypeEdit)
                         If CInt(winTranslationTypeEdit.Id) = ID Then

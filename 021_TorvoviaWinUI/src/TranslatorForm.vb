@@ -73,7 +73,7 @@ Public Class TranslatorForm
             ' Passes the ID of the record just opened rather than the parameter. TranslationID
             ' returns 0 when the record is new.
             ScreenTextTranslationTable = TranslationUtil.DebugEnglishWordsCacheToTable(mSysArgs, TranslationID, BusinessObject.TranslationTypeDescription, BusinessObject.TranslatePivotReports)
-            Text = "DUMP MODE - Translating " & Application.ProductName
+            Text = "DUMP MODE - Translating " & System.Windows.Forms.Application.ProductName
         Else
             ScreenTextTranslationTable = TranslationUtil.GetTranslatorScreenTextUIDataTable(mSysArgs, TranslationID, BusinessObject.TranslationTypeDescription, englishWords, BusinessObject.TranslatePivotReports)
         End If
@@ -276,7 +276,7 @@ Public Class TranslatorForm
             If messagesOnSelected Then
                 .FileName = $"Exglish text for Messages.xlsx"
             ElseIf TranslationUtil.IsDebugCacheAllTranslatedWordsOn Then
-                .FileName = $"Engish text for {Application.ProductName}.xlsx"
+                .FileName = $"Engish text for {System.Windows.Forms.Application.ProductName}.xlsx"
             Else
                 .FileName = $"{BusinessObject.TranslationTypeDescription}_for_{TranslatingItemName}.xlsx"
             End If

@@ -1154,7 +1154,7 @@ Partial Public Class UIHelper
     ''' <summary>
     ''' Call this from a CustomColumnSort handler. It applies only to columnFieldName. The grid's
     ''' data source must be a DataView, because rows are read from it by list index. Both values are
-    ''' compared as Doubles from Util.AlphaNumericToDouble.
+    ''' compared as Doubles from Core.Util.AlphaNumericToDouble.
     ''' </summary>
     Public Shared Sub XtraGridViewCustomColumnSortForAlphaNumeric(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Base.CustomColumnSortEventArgs, ByVal columnFieldName As String)
 
@@ -1165,8 +1165,8 @@ Partial Public Class UIHelper
             ' Handled is set so the grid uses Result instead of its own ordering.
             e.Handled = True
 
-            Dim value1 As Double = Util.AlphaNumericToDouble(row1(columnFieldName))
-            Dim value2 As Double = Util.AlphaNumericToDouble(row2(columnFieldName))
+            Dim value1 As Double = Core.Util.AlphaNumericToDouble(row1(columnFieldName))
+            Dim value2 As Double = Core.Util.AlphaNumericToDouble(row2(columnFieldName))
 
             e.Result = System.Collections.Comparer.Default.Compare(value1, value2)
         End If
@@ -1244,7 +1244,7 @@ Partial Public Class UIHelper
                 With options.DocumentOptions
                     ' The product name and the Windows user name go into the PDF document
                     ' properties.
-                    .Application = Application.ProductName
+                    .Application = System.Windows.Forms.Application.ProductName
                     .Author = Environment.UserName
                 End With
                 report.ExportToPdf(fileName, options)
@@ -1342,7 +1342,7 @@ Partial Public Class UIHelper
                 Dim options As New PdfExportOptions
                 options.ImageQuality = PdfJpegImageQuality.High
                 With options.DocumentOptions
-                    .Application = Application.ProductName
+                    .Application = System.Windows.Forms.Application.ProductName
                     .Author = Environment.UserName
                 End With
                 chart.ExportToPdf(fileName, options)
@@ -1427,7 +1427,7 @@ Partial Public Class UIHelper
                 Dim options As New PdfExportOptions
                 options.ImageQuality = PdfJpegImageQuality.High
                 With options.DocumentOptions
-                    .Application = Application.ProductName
+                    .Application = System.Windows.Forms.Application.ProductName
                     .Author = Environment.UserName
                 End With
                 pivotGrid.ExportToPdf(fileName, options)
@@ -1554,7 +1554,7 @@ Partial Public Class UIHelper
                         Dim options As New PdfExportOptions
                         options.ImageQuality = PdfJpegImageQuality.High
                         With options.DocumentOptions
-                            .Application = Application.ProductName
+                            .Application = System.Windows.Forms.Application.ProductName
                             .Author = Environment.UserName
                         End With
                         grid.MainView.ExportToPdf(fileName, options)
@@ -2012,7 +2012,7 @@ Partial Public Class UIHelper
             CType(Ctrl, Repository.RepositoryItemLookUpEdit).DataSource = Nothing
 
         ElseIf TypeOf Ctrl Is rsMultiSelectLookupControl Then
-            CType(Ctrl, rsMultiSelectLookupControl).SetRecords(Nothing)
+            CType(Ctrl, rsMultiSelectLookupControl).Init(CType(Nothing, DataTable))
 
         Else
             Throw New Exception("Object type not supported for ComboBoxBindNoDatasource")
@@ -2100,7 +2100,7 @@ Partial Public Class UIHelper
                     .ValueMember = MyDataTable.Columns(0).ColumnName
                     .DisplayMember = MyDataTable.Columns(1).ColumnName
                 End If
-                .SetRecords(MyDataTable)
+                .Init(MyDataTable)
             End With
 
         Else
@@ -2580,7 +2580,7 @@ Partial Public Class UIHelper
         ' Optionally will unhide a hidden form or restore a minimied form to its original statle if showIfFound = True.
 
         Dim formsFound As TForm() = GetExistingForms(Of TForm)(formArgs)
-        ' When several forms match, the first in Application.OpenForms order is returned.
+        ' When several forms match, the first in System.Windows.Forms.Application.OpenForms order is returned.
         If formsFound Is Nothing OrElse formsFound.Count = 0 Then
             Return Nothing
         End If
@@ -2647,7 +2647,7 @@ Partial Public Class UIHelper
     ''' </summary>
     Public Shared Function GetExistingForms(Of TForm As Form)(ByVal searchMethod As Func(Of TForm, Boolean)) As TForm()
         Dim sourceFormEnumerable As IEnumerable(Of TForm) = _
-            From form2 In Application.OpenForms.OfType(Of TForm)() _
+            From form2 In System.Windows.Forms.Application.OpenForms.OfType(Of TForm)() _
             Where Not form2.IsDisposed _
              AndAlso searchMethod(form2) _
             Select form2

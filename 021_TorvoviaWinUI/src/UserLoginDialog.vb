@@ -14,7 +14,7 @@ Public Class UserLoginDialog
 
 #Region "Declarations"
     Dim mApp As Torvovia.Interfaces.ISeltaRenApplication
-    Private _ClientType As Torvovia.Interfaces.ISystemArguments.ClientTypeIndex = Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.Direct
+    Private _ClientType As Torvovia.Interfaces.ISystemArguments.ClientTypeIndex = Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.Windows
     Public CancelClicked As Boolean
 
     Private _ShowTranslationSelectionOnLogOnForm As Boolean
@@ -42,6 +42,29 @@ Public Class UserLoginDialog
             UserId = mnUserId
         End Get
     End Property
+
+    ''' <summary>
+    ''' Takes the application to log on to and the start-up settings; called before OpenForm.
+    ''' </summary>
+    Public Sub Init(MyApp As ISeltaRenApplication, startUpArgs As StartUpArguments) Implements IUserLoginDialog.Init
+        mApp = MyApp
+        _StartUpArgs = startUpArgs
+        mUserPreLoginSettings = If(startUpArgs.UserPreLoginSettings, New UserPreLoginSettings)
+        ShowTranslationSelectionOnLogOnForm = startUpArgs.ShowTranslationSelectionOnLogOnForm
+    End Sub
+
+    ''' <summary>
+    ''' Fills the form from the settings kept from the last logon.
+    ''' </summary>
+    Private Sub DefaultsLoad()
+        With mUserPreLoginSettings
+            Me.LogonName = .LogonName
+            Me.SavePassword = .SavePassword
+            If .SavePassword AndAlso Len(.LogonPassword) > 0 Then Me.Password = Decrypt(.LogonPassword)
+            Me.AutoConnect = .AutoConnect
+            Me.UseWindowsUserNameToLogon = .UseWindowsUserNameToLogon
+        End With
+    End Sub
 
     Public Property ShowTranslationSelectionOnLogOnForm As Boolean
         Get
@@ -185,7 +208,7 @@ Public Class UserLoginDialog
         Try
             If Not LogonIsValid(False) Then
                 Select Case _ClientType
-                    Case ISystemArguments.ClientTypeIndex.Direct
+                    Case ISystemArguments.ClientTypeIndex.Windows
                         If mApp.RestartRecommended Then
                             Me.Ok = False
                             Me.Close()
@@ -301,7 +324,7 @@ Public Class UserLoginDialog
         End If
         Dim radCor As ISeltaRenAppSettings
         Select Case mApp.SysArgs.ClientType
-            Case ISystemArguments.ClientTypeIndex.Direct
+            Case ISystemArguments.ClientTypeIndex.Windows
                 If Not mApp.Login(Me.LogonName, Me.Password, bUsingWindowsAuthentication) Then
                     LogonFailDisplay(mApp.ReturnErrors(0).ToString)
                     Me.Password = String.Empty

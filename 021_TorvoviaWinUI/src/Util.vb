@@ -66,7 +66,7 @@ Public NotInheritable Class Util
                                       ByVal logType As System.Diagnostics.EventLogEntryType)
         ' Each entry starts with the executable path and version.
         message = Application.ExecutablePath + " v" + Application.ProductVersion + vbCrLf + message
-        Dim source As String = Application.ProductName
+        Dim source As String = System.Windows.Forms.Application.ProductName
         ' Checking for and creating an event source needs administrative rights, and the
         ' source is registered under the Application log.
         If Not System.Diagnostics.EventLog.SourceExists(source) Then

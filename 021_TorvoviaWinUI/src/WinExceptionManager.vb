@@ -37,7 +37,7 @@ Public Class WinExceptionManager
     Public Shared ReadOnly Property TempExceptionLogFileName() As String
         Get
             ' One log file per product in the user's temp folder, e.g. "Orders_CrashLog.txt".
-            TempExceptionLogFileName = Path.Combine(Path.GetTempPath, Application.ProductName & "_CrashLog.txt")
+            TempExceptionLogFileName = Path.Combine(Path.GetTempPath, System.Windows.Forms.Application.ProductName & "_CrashLog.txt")
         End Get
     End Property
     Public Shared Property CatchUnhandledErrors() As Boolean
@@ -56,10 +56,10 @@ Public Class WinExceptionManager
         End Set
     End Property
     Public Shared Sub StartHandling()
-        AddHandler Application.ThreadException, AddressOf ThreadExceptionHandler
+        AddHandler System.Windows.Forms.Application.ThreadException, AddressOf ThreadExceptionHandler
         ' This must run before the application creates its first window, or it throws
         ' InvalidOperationException.
-        Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
+        System.Windows.Forms.Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
         ' Covers exceptions on threads other than the UI thread. The process still ends after
         ' this handler returns.
         AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf UnhandledExceptionHandler
@@ -68,7 +68,7 @@ Public Class WinExceptionManager
 
     Public Shared Sub StopHandling()
 
-        RemoveHandler Application.ThreadException, AddressOf ThreadExceptionHandler
+        RemoveHandler System.Windows.Forms.Application.ThreadException, AddressOf ThreadExceptionHandler
         RemoveHandler AppDomain.CurrentDomain.UnhandledException, AddressOf UnhandledExceptionHandler
         mIsHandled = False
     End Sub
@@ -84,7 +84,7 @@ Public Class WinExceptionManager
         objErrorForm.ShowDialog()
     End Function
 
-    '   Handle the Application.ThreadException event
+    '   Handle the System.Windows.Forms.Application.ThreadException event
     Public Shared Sub ThreadExceptionHandler(ByVal sender As Object, ByVal e As System.Threading.ThreadExceptionEventArgs)
         GenericExceptionHandler(e.Exception)
     End Sub
@@ -125,7 +125,7 @@ Public Class WinExceptionManager
             ' source and the process may not create it. The failure is ignored so the error
             ' dialog still shows.
             Try
-                EventLog.WriteEntry(Application.ProductName, objException.Message, EventLogEntryType.Error)
+                EventLog.WriteEntry(System.Windows.Forms.Application.ProductName, objException.Message, EventLogEntryType.Error)
             Catch ex As Exception
                 '   Do nothing I guess!!
             End Try

@@ -295,7 +295,7 @@ Public Class rsBaseGenericUserControlContainer
                         'if not blank then add the filter 
                         If Not ignoreValue.Equals(ctrl.EditValue) Then
                             'set the filter value
-                            .SetProperty(propName, ctrl.EditValue, "=")
+                            .SetProperty(propName, ctrl.EditValue, New Object() {"="})
                             ctrl = Nothing
                         End If
                     End If
@@ -345,7 +345,7 @@ Public Class rsBaseGenericUserControlContainer
 
                         Else
                             'set the filter value
-                            .SetProperty(propName, ctrl.EditValue, "=")
+                            .SetProperty(propName, ctrl.EditValue, New Object() {"="})
                         End If
                         ctrl = Nothing
                     End If
@@ -353,11 +353,11 @@ Public Class rsBaseGenericUserControlContainer
                     ' Yes filters on 1 and Any adds no filter. Every other state filters on 0.
                     Select Case DirectCast(ctlr, rsYesNoAnyControl).YesNoAnyState
                         Case Torvovia.Core.Data.YesNoAnyState.Yes
-                            .SetProperty(propName, 1, "=")
+                            .SetProperty(propName, 1, New Object() {"="})
                         Case Torvovia.Core.Data.YesNoAnyState.Any
                         Case Else
                             'set the filter value
-                            .SetProperty(propName, 0, "=")
+                            .SetProperty(propName, 0, New Object() {"="})
                     End Select
                 End If
             Next

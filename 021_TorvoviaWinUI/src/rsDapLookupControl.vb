@@ -586,7 +586,7 @@ Public Class rsDapLookupControl
     ''' <summary>
     ''' Disposes the control, so it cannot be used after Close.
     ''' </summary>
-    Public Sub Close() Implements IRadUserControl.Close
+    Public Sub Close()
         Dispose()
     End Sub
 End Class

@@ -557,11 +557,11 @@ Public ReadOnly Property EnableIsoTimeToggle() As Boolean
 
 
     Private Sub dtpFrom_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpFrom.Popup
-        DateEditPopUpConvertNullDateToNow(sender, e)
+        UIHelper.DateEditPopUpConvertNullDateToNow(sender, e)
     End Sub
 
     Private Sub dtpTo_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpTo.Popup
-        DateEditPopUpConvertNullDateToNow(sender, e)
+        UIHelper.DateEditPopUpConvertNullDateToNow(sender, e)
     End Sub
 
     Private Sub LkpDynamicRange_EditValueChanged(sender As Object, e As EventArgs) Handles LkpDynamicRange.EditValueChanged
@@ -618,7 +618,7 @@ Public ReadOnly Property EnableIsoTimeToggle() As Boolean
         Try
             Dim dt As DataTable = DynamicDateParameterInfo.ToDataTable()
             AddItemToDataTable(dt, Constants.addItemIndex.ddlCaptionAllOption)
-            ComboBoxBindDataTable(dt, LkpDynamicRange)
+            UIHelper.ComboBoxBindDataTable(dt, LkpDynamicRange)
             ' The selection is reset before mDynamicRangeLoaded is set, so this reset runs no
             ' range lookup.
             DynamicRangeSelectedValue = Nothing
@@ -633,8 +633,8 @@ Public ReadOnly Property EnableIsoTimeToggle() As Boolean
             AddItemToDataTable(dt, 0)
             ' Each lookup gets its own copy of the table, so the two are not bound to the same
             ' DataTable.
-            ComboBoxBindDataTable(dt.Copy(), cmbIsoFrom)
-            ComboBoxBindDataTable(dt.Copy(), cmbIsoTo)
+            UIHelper.ComboBoxBindDataTable(dt.Copy(), cmbIsoFrom)
+            UIHelper.ComboBoxBindDataTable(dt.Copy(), cmbIsoTo)
         Catch ex As Exception
             ShowErr("Error Loading Iso Week List", ex)
         End Try

@@ -950,11 +950,11 @@ Public Class rsLookupControl
         End If
     End Function
 
-    Public Sub SetError(ByVal value As String)
+    Public Sub SetError(ByVal value As String) Implements Torvovia.Interfaces.IRadUserControl.SetError
         ErrProvLookUp.SetError(LastVisibleControl, value)
     End Sub
 
-    Public Sub ClearError()
+    Public Sub ClearError() Implements Torvovia.Interfaces.IRadUserControl.ClearError
         ErrProvLookUp.Clear()
     End Sub
 #End Region

@@ -170,9 +170,9 @@ Public Class rsReportCriteriaFilterControl
         ' If no handler of BeforeShowSelectionForm added parameters, the form receives Nothing
         ' instead of an empty argument set.
         If filterArgsForComboBoxes.FilterParameters.Count = 0 Then
-            frm = New SelectFilterValues(BusinessObjectType:=BusinessObject, ListControlType:=ListControlType, filterArgsForComboBoxes:=Nothing, cv:=EditValue, ObjectEventID:=ObjectEventID, DisplayMember:=RangeControl.DisplayMember, ValueMember:=RangeControl.ValueMember, dataSource:=RangeControl.DataSource(), FieldDescription:=FieldDescription, ReportName:=ReportName)
+            frm = New SelectFilterValues(BusinessObject, ListControlType, Nothing, EditValue, ObjectEventID, RangeControl.DisplayMember, RangeControl.ValueMember, RangeControl.DataSource(), FieldDescription, ReportName)
         Else
-            frm = New SelectFilterValues(BusinessObjectType:=BusinessObject, ListControlType:=ListControlType, filterArgsForComboBoxes:=filterArgsForComboBoxes, cv:=EditValue, ObjectEventID:=ObjectEventID, DisplayMember:=RangeControl.DisplayMember, ValueMember:=RangeControl.ValueMember, dataSource:=RangeControl.DataSource(), FieldDescription:=FieldDescription, ReportName:=ReportName)
+            frm = New SelectFilterValues(BusinessObject, ListControlType, filterArgsForComboBoxes, EditValue, ObjectEventID, RangeControl.DisplayMember, RangeControl.ValueMember, RangeControl.DataSource(), FieldDescription, ReportName)
         End If
         ' The form is shown non-modally, so its values come back later through evtObjectChanged
         ' rather than when Show returns.

@@ -67,7 +67,7 @@ Public Class rsSqlCatalogListControl
 
             Dim toExclude = CatalogsToExclude.Split(";")
             Dim excludeList As New System.Text.StringBuilder
-            For Each str In toExclude
+            For Each str As String In toExclude
                 If excludeList.Length > 0 Then excludeList.Append(",")
                 excludeList.Append(String.Format("'{0}'", str.Replace("'", "''")))
             Next

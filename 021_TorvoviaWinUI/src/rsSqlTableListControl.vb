@@ -121,7 +121,7 @@ Public Class rsSqlTableListControl
                 End If
             End If
             Dim excludeList As New System.Text.StringBuilder
-            For Each str In toExclude
+            For Each str As String In toExclude
                 If excludeList.Length > 0 Then excludeList.Append(",")
                 ' Doubling single quotes keeps each name inside its SQL string literal.
                 excludeList.Append(String.Format("'{0}'", str.Replace("'", "''")))

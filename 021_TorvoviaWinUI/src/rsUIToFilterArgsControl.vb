@@ -280,7 +280,7 @@ Public Class rsUIToFilterArgsControl
 		ElseIf TypeOf Me.Control Is rsReportCriteriaFilterControl Then
 			With CType(Me.Control, rsReportCriteriaFilterControl)
 				Dim editValue = .EditValue
-				If editValue.FilterType = rsReportCriteriaFilterControl.FilterTypeIndex.MultiSelection Then
+				If editValue.FilterType = rsReportCriteriaFilterControl.FilterTypeIndex.SelectValues Then
 					controlValue = editValue.SelectedIDs
 				Else
 					controlValue = New ReportFilterItem.Range With {

@@ -304,6 +304,15 @@ namespace DevExpress.XtraReports.UI
         public XRTableCellCollection Cells { get; }
         public double Weight { get; set; } = 1d;
         public XRTable Table { get { return Parent as XRTable; } }
+        internal float ColumnWidth(XRTableCell cell) { double total = Cells.Sum(c => c.Weight); return total <= 0 ? 0f : (float)((Table?.WidthF ?? WidthF) * cell.Weight / total); }
+        // Removes the cell; the cell to its left (or, for the first cell, to its right) takes its weight.
+        public void DeleteCell(XRTableCell cell)
+        {
+            int i = Cells.IndexOf(cell);
+            if (i < 0) return;
+            Cells.Remove(cell);
+            if (Cells.Count > 0) Cells[Math.Max(0, i - 1)].Weight += cell.Weight;
+        }
     }
 
     public class XRTableRowCollection : IEnumerable<XRTableRow>
@@ -328,18 +337,35 @@ namespace DevExpress.XtraReports.UI
         public XRTable() { Rows = new XRTableRowCollection(this); }
         public XRTableRowCollection Rows { get; }
         public void DeleteRow(XRTableRow row) { Rows.Remove(row); }
-        public void DeleteColumn(XRTableCell cell)
+        public void DeleteColumn(XRTableCell cell) { DeleteColumn(cell, false); }
+        // Removes the cell's column from every row; autoShrinkTable narrows the table by the column's width, otherwise the other cells share it.
+        public void DeleteColumn(XRTableCell cell, bool autoShrinkTable)
         {
             int i = cell.Row?.Cells.IndexOf(cell) ?? -1;
             if (i < 0) return;
-            foreach (var r in Rows.ToList()) if (i < r.Cells.Count) r.Cells.Remove(r.Cells[i]);
+            float removed = cell.Row.ColumnWidth(cell);
+            foreach (var r in Rows.ToList()) if (i < r.Cells.Count) { if (autoShrinkTable) r.Cells.Remove(r.Cells[i]); else r.DeleteCell(r.Cells[i]); }
+            if (autoShrinkTable) WidthF = Math.Max(0f, WidthF - removed);
         }
-        public XRTableCell InsertColumnToRight(XRTableCell cell)
+        public XRTableCell[] InsertColumnToRight(XRTableCell cell) { return InsertColumnToRight(cell, false); }
+        // Puts a new cell right of the given column in every row that reaches it. The new cell takes half of its left neighbour's
+        // weight; with autoExpandTable the neighbour keeps its width and the table grows by the new column instead.
+        public XRTableCell[] InsertColumnToRight(XRTableCell cell, bool autoExpandTable)
         {
-            int i = cell.Row?.Cells.IndexOf(cell) ?? -1;
-            XRTableCell added = null;
-            foreach (var r in Rows) { var c = new XRTableCell(); r.Cells.Insert(Math.Min(i + 1, r.Cells.Count), c); if (r == cell.Row) added = c; }
-            return added;
+            int i = cell == null ? int.MaxValue : cell.Row?.Cells.IndexOf(cell) ?? -1;
+            var added = new List<XRTableCell>();
+            float grow = 0f;
+            foreach (var r in Rows)
+            {
+                if (r.Cells.Count == 0) continue;
+                var left = r.Cells[Math.Min(i, r.Cells.Count - 1)];
+                var c = new XRTableCell { Weight = left.Weight / 2 };
+                if (autoExpandTable) grow = Math.Max(grow, r.ColumnWidth(left) / 2); else left.Weight /= 2;
+                r.Cells.Insert(r.Cells.IndexOf(left) + 1, c);
+                added.Add(c);
+            }
+            WidthF += grow;
+            return added.ToArray();
         }
     }
 

@@ -627,6 +627,7 @@ namespace DevExpress.XtraReports.UI
         public void ExportToText(string path, TextExportOptions options) { ExportToText(path); }
         public void ExportToHtml(Stream stream) { Document().ExportToHtml(stream); }
         public void ExportToHtml(string path) { Document().ExportToHtml(path); }
+        public void ExportToHtml(string path, HtmlExportOptions options) { ExportToHtml(path); }
 
         public void Print() { Print(PrinterName); }
         public void Print(string printerName) { Document().Print(printerName); }

@@ -610,7 +610,7 @@ namespace DevExpress.XtraBars.Docking
     public class DockPanelImageOptions { public Image Image { get; set; } public Utils.Svg.SvgImage SvgImage { get; set; } public int ImageIndex { get; set; } = -1; }
     public class DockPanelOptions { public bool ShowCloseButton { get; set; } = true; public bool ShowAutoHideButton { get; set; } = true; public bool ShowMaximizeButton { get; set; } = true; public bool FloatOnDblClick { get; set; } = true; public bool AllowFloating { get; set; } = true; }
 
-    public class DockPanelCollection : List<DockPanel> { public DockPanel this[string name] => this.FirstOrDefault(p => p.Name == name || p.Text == name); }
+    public class DockPanelCollection : List<DockPanel> { public DockPanel this[string name] => this.FirstOrDefault(p => p.Name == name || p.Text == name); public DockPanel this[Guid id] => this.FirstOrDefault(p => p.ID == id); }
 
     public class DockManager : Component, ISupportInitialize
     {

@@ -23,6 +23,8 @@ namespace DevExpress.XtraCharts
 
     public class ChartElement { public object Tag { get; set; } }
     public enum SortingMode { None, Ascending, Descending }
+    public enum FillMode { Empty, Solid, Gradient, Hatch }
+    public class FillStyle2D { public FillMode FillMode { get; set; } }
     public class ChartOptionsPrint { public Printing.PrintSizeMode SizeMode { get; set; } }
     public class Annotation : ChartElement { public string Name { get; set; } = ""; }
     public class AnnotationCollection : List<Annotation> { }
@@ -42,7 +44,7 @@ namespace DevExpress.XtraCharts
     public class SeriesPointCollection : List<SeriesPoint> { public new void AddRange(IEnumerable<SeriesPoint> points) => base.AddRange(points); public void AddRange(SeriesPoint[] points) => base.AddRange(points); }
 
     public class SeriesViewBase : ChartElement { public Color Color { get; set; } public object Colorizer { get; set; } }
-    public class BarSeriesView : SeriesViewBase { public double BarWidth { get; set; } = 0.6; }
+    public class BarSeriesView : SeriesViewBase { public double BarWidth { get; set; } = 0.6; public FillStyle2D FillStyle { get; } = new FillStyle2D(); }
     public class SideBySideBarSeriesView : BarSeriesView { }
     public class LineSeriesView : SeriesViewBase { }
     public class PointSeriesView : SeriesViewBase { }
@@ -77,10 +79,16 @@ namespace DevExpress.XtraCharts
         public bool ShowInLegend { get; set; } = true;
         public string LegendTextPattern { get; set; } = "";
         public DefaultBoolean LabelsVisibility { get; set; }
+        public SortingMode SeriesPointsSorting { get; set; }
         public SeriesPointCollection Points { get; } = new SeriesPointCollection();
         public void ChangeView(ViewType viewType) => View = SeriesViewFactory.Create(viewType);
     }
-    public class ValueDataMemberCollection : List<string> { public void AddRange(string[] members) => base.AddRange(members); }
+    public class ValueDataMemberCollection : List<string>
+    {
+        public void AddRange(string[] members) => base.AddRange(members);
+        // Setting a member past the end fills the gap, as a view has room for its values from the start.
+        public new string this[int index] { get => index < Count ? base[index] : ""; set { while (Count <= index) Add(""); base[index] = value; } }
+    }
 
     public class Series : SeriesBase
     {
@@ -90,7 +98,6 @@ namespace DevExpress.XtraCharts
         public object DataSource { get; set; }
         public bool Visible { get; set; } = true;
         public string LegendText { get; set; } = "";
-        public SortingMode SeriesPointsSorting { get; set; }
         // The points, from Points or read from DataSource with ArgumentDataMember/ValueDataMembers.
         internal IEnumerable<SeriesPoint> EffectivePoints(object chartDataSource)
         {
@@ -100,7 +107,7 @@ namespace DevExpress.XtraCharts
             if (list == null) return Points;
             return list.Cast<object>().Select(r => new SeriesPoint(Field(r, ArgumentDataMember), ValueDataMembers.Select(v => Field(r, v)).ToArray()));
         }
-        static object Field(object row, string name) => TypeDescriptor.GetProperties(row).Find(name, true)?.GetValue(row);
+        internal static object Field(object row, string name) => TypeDescriptor.GetProperties(row).Find(name, true)?.GetValue(row);
     }
     public class SeriesCollection : List<Series> { public void AddRange(Series[] series) => base.AddRange(series); }
 
@@ -176,6 +183,7 @@ namespace DevExpress.XtraCharts
         public bool InSeriesLabel { get; set; }
         public Series Series { get; set; }
         public SeriesPoint SeriesPoint { get; set; }
+        public object HitObject { get; set; }
     }
     public class HotTrackEventArgs : EventArgs
     {
@@ -219,25 +227,47 @@ namespace DevExpress.XtraCharts
         public event HotTrackEventHandler ObjectSelected;
         public event CustomDrawSeriesEventHandler CustomDrawSeries;
         public void RefreshData() => Invalidate();
-        public ChartHitInfo CalcHitInfo(Point p) => new ChartHitInfo();
+        // With SeriesDataMember set, one series for each value of that column, laid out as SeriesTemplate says.
+        IEnumerable<Series> TemplateSeries()
+        {
+            var rows = string.IsNullOrEmpty(SeriesDataMember) || DataSource == null ? null : ListBindingHelper.GetList(DataSource) as IList;
+            if (rows == null) return Enumerable.Empty<Series>();
+            var t = SeriesTemplate;
+            return rows.Cast<object>().GroupBy(r => Convert.ToString(XtraCharts.Series.Field(r, SeriesDataMember))).Select(g =>
+            {
+                var s = new Series { Name = g.Key, View = t.View, Label = t.Label, ShowInLegend = t.ShowInLegend, SeriesPointsSorting = t.SeriesPointsSorting };
+                s.Points.AddRange(g.Select(r => new SeriesPoint(XtraCharts.Series.Field(r, t.ArgumentDataMember), t.ValueDataMembers.Where(v => v.Length > 0).Select(v => XtraCharts.Series.Field(r, v)).ToArray())));
+                return s;
+            });
+        }
+        // The shapes drawn last, with their series and point, for hit testing.
+        readonly List<Tuple<System.Drawing.Drawing2D.GraphicsPath, Series, SeriesPoint>> shapes = new List<Tuple<System.Drawing.Drawing2D.GraphicsPath, Series, SeriesPoint>>();
+        void AddShape(Series s, SeriesPoint p, Action<System.Drawing.Drawing2D.GraphicsPath> add) { var path = new System.Drawing.Drawing2D.GraphicsPath(); add(path); shapes.Add(Tuple.Create(path, s, p)); }
+        public ChartHitInfo CalcHitInfo(Point p)
+        {
+            var hit = shapes.LastOrDefault(t => t.Item1.IsVisible(p));
+            return hit == null ? new ChartHitInfo() : new ChartHitInfo { InSeries = true, Series = hit.Item2, SeriesPoint = hit.Item3, HitObject = hit.Item2 };
+        }
         protected override void OnMouseClick(MouseEventArgs e) { base.OnMouseClick(e); var hi = CalcHitInfo(e.Location); ObjectSelected?.Invoke(this, new HotTrackEventArgs(this, null, hi)); }
         protected override void OnMouseMove(MouseEventArgs e) { base.OnMouseMove(e); if (RuntimeHitTesting) ObjectHotTracked?.Invoke(this, new HotTrackEventArgs(this, null, CalcHitInfo(e.Location))); }
         protected override void OnPaint(PaintEventArgs e) { base.OnPaint(e); Draw(e.Graphics, ClientRectangle); }
         internal void Draw(Graphics g, Rectangle bounds)
         {
             g.Clear(BackColor);
+            foreach (var t in shapes) t.Item1.Dispose();
+            shapes.Clear();
             int top = bounds.Top + 4;
             foreach (var t in Titles) { var f = t.Font ?? Font; var sz = g.MeasureString(t.Text, f); g.DrawString(t.Text, f, Brushes.Black, bounds.Left + (bounds.Width - sz.Width) / 2, top); top += (int)sz.Height + 2; }
-            var series = Series.Where(s => s.Visible).ToList();
+            var series = Series.Where(s => s.Visible).Concat(TemplateSeries()).ToList();
             foreach (var s in series) CustomDrawSeries?.Invoke(this, new CustomDrawSeriesEventArgs(s));
             var area = Rectangle.FromLTRB(bounds.Left + 40, top + 4, bounds.Right - 10, bounds.Bottom - 24);
             if (area.Width < 10 || area.Height < 10 || series.Count == 0) return;
-            var pts = series.Select(s => s.EffectivePoints(DataSource).ToList()).ToList();
+            var pts = series.Select(s => s.EffectivePoints(DataSource)).Select((p, i) => series[i].SeriesPointsSorting == SortingMode.None ? p.ToList() : series[i].SeriesPointsSorting == SortingMode.Ascending ? p.OrderBy(x => x.Argument).ToList() : p.OrderByDescending(x => x.Argument).ToList()).ToList();
             if (series[0].View is PieSeriesView)
             {
                 var p = pts[0]; double total = p.Sum(x => Math.Abs(x.Value)); if (total <= 0) return;
                 int d = Math.Min(area.Width, area.Height); var r = new Rectangle(area.Left + (area.Width - d) / 2, area.Top, d, d); float a = 0;
-                for (int i = 0; i < p.Count; i++) { float sw = (float)(360 * Math.Abs(p[i].Value) / total); using (var b = new SolidBrush(palette[i % palette.Length])) g.FillPie(b, r, a, sw); a += sw; }
+                for (int i = 0; i < p.Count; i++) { float sw = (float)(360 * Math.Abs(p[i].Value) / total); using (var b = new SolidBrush(palette[i % palette.Length])) g.FillPie(b, r, a, sw); var start = a; AddShape(series[0], p[i], path => path.AddPie(r, start, sw)); a += sw; }
                 return;
             }
             double max = Math.Max(1e-9, pts.SelectMany(x => x).Select(x => x.Value).DefaultIfEmpty(0).Max());
@@ -249,7 +279,9 @@ namespace DevExpress.XtraCharts
                     for (int i = 0; i < pts[si].Count; i++)
                     {
                         float h = (float)(area.Height * Math.Max(0, pts[si][i].Value) / max);
-                        g.FillRectangle(b, area.Left + i * slot + slot * 0.1f + si * bw, area.Bottom - h, bw, h);
+                        var bar = new RectangleF(area.Left + i * slot + slot * 0.1f + si * bw, area.Bottom - h, bw, h);
+                        g.FillRectangle(b, bar);
+                        AddShape(series[si], pts[si][i], path => path.AddRectangle(bar));
                         if (si == 0) g.DrawString(Convert.ToString(pts[si][i].Argument), Font, Brushes.Black, area.Left + i * slot, area.Bottom + 2);
                     }
         }
@@ -260,6 +292,7 @@ namespace DevExpress.XtraCharts
         public void ExportToPdf(string path, XtraPrinting.PdfExportOptions options) => ExportToPdf(path);
         public void ExportToHtml(string path) { var img = Path.ChangeExtension(path, ".png"); ExportToImage(img, ImageFormat.Png); File.WriteAllText(path, "<html><body><img src=\"" + Path.GetFileName(img) + "\"/></body></html>"); }
         public void ExportToXls(string path) => ExportToImage(path, ImageFormat.Png);
+        public void ExportToXls(string path, XtraPrinting.XlsExportOptions options) => ExportToXls(path);
         public void ExportToXlsx(string path) => ExportToImage(path, ImageFormat.Png);
         public void SaveToStream(Stream stream) { using (var w = new StreamWriter(stream, System.Text.Encoding.UTF8, 1024, true)) foreach (var s in Series) w.WriteLine(s.Name + "|" + s.ArgumentDataMember + "|" + string.Join(",", s.ValueDataMembers)); }
         public void LoadFromStream(Stream stream) { }

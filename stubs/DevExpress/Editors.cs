@@ -26,17 +26,30 @@ namespace DevExpress.XtraEditors
 
     public class XtraForm : Form
     {
-        public XtraForm() { AutoScaleMode = AutoScaleMode.None; }
+        public XtraForm() { AutoScaleMode = AutoScaleMode.None; ScaleDPI = new ScaleHelper(this); }
+        protected ScaleHelper ScaleDPI { get; }
         public LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new LookAndFeel.UserLookAndFeel();
         public AppearanceObject Appearance { get; } = new AppearanceObject();
         public FormIconOptions IconOptions { get; } = new FormIconOptions();
         public bool AllowFormGlass { get; set; }
         public DefaultBoolean FormBorderEffect { get; set; }
     }
-    public class FormIconOptions { public Icon Icon { get; set; } public Image Image { get; set; } public bool ShowIcon { get; set; } = true; }
+    public class FormIconOptions { public Icon Icon { get; set; } public Image Image { get; set; } public Image LargeImage { get; set; } public bool ShowIcon { get; set; } = true; }
+
+    // Scales sizes laid out at 96 dpi to the dpi of the control's screen.
+    public class ScaleHelper
+    {
+        readonly Control control;
+        public ScaleHelper(Control control) { this.control = control; }
+        float Factor { get { try { using (var g = control.CreateGraphics()) return g.DpiX / 96f; } catch (Exception) { return 1f; } } }
+        public int ScaleHorizontal(int value) => (int)Math.Round(value * Factor);
+        public int ScaleVertical(int value) => (int)Math.Round(value * Factor);
+        public Size ScaleSize(Size size) { var f = Factor; return new Size((int)Math.Round(size.Width * f), (int)Math.Round(size.Height * f)); }
+    }
 
     public class DirectXForm : XtraForm
     {
+        public HtmlTemplate HtmlTemplate { get; } = new HtmlTemplate();
         public DirectXFormContainerControl DirectXFormContainer { get; set; }
     }
     public class DirectXFormContainerControl : Panel { }
@@ -244,6 +257,24 @@ namespace DevExpress.XtraEditors
         public void EndInit() { }
     }
 
+    // Shows a control in a dialog with the given buttons.
+    public static class XtraDialog
+    {
+        public static DialogResult Show(Control content, string caption, MessageBoxButtons buttons)
+        {
+            using (var f = new XtraForm { Text = caption, FormBorderStyle = FormBorderStyle.FixedDialog, StartPosition = FormStartPosition.CenterParent, MinimizeBox = false, MaximizeBox = false, AutoSize = true, AutoSizeMode = AutoSizeMode.GrowAndShrink })
+            {
+                var bar = new FlowLayoutPanel { Dock = DockStyle.Bottom, FlowDirection = FlowDirection.RightToLeft, AutoSize = true };
+                var results = buttons == MessageBoxButtons.OK ? new[] { DialogResult.OK } : buttons == MessageBoxButtons.YesNo ? new[] { DialogResult.No, DialogResult.Yes } : buttons == MessageBoxButtons.YesNoCancel ? new[] { DialogResult.Cancel, DialogResult.No, DialogResult.Yes } : new[] { DialogResult.Cancel, DialogResult.OK };
+                foreach (var r in results) bar.Controls.Add(new Button { Text = r.ToString(), DialogResult = r });
+                var body = new Panel { Dock = DockStyle.Fill, AutoSize = true };
+                body.Controls.Add(content);
+                f.Controls.Add(body); f.Controls.Add(bar);
+                try { return f.ShowDialog(); } finally { body.Controls.Remove(content); }
+            }
+        }
+    }
+
     public static class XtraMessageBox
     {
         public static bool AllowHtmlText { get; set; }
@@ -408,6 +439,7 @@ namespace DevExpress.XtraEditors
         public void Paste() => TextBox.Paste();
         public void Cut() => TextBox.Cut();
         public void ScrollToCaret() => TextBox.ScrollToCaret();
+        public void Select(int start, int length) => TextBox.Select(start, length);
     }
 
     public class MemoEdit : TextEdit
@@ -1089,6 +1121,7 @@ namespace DevExpress.XtraEditors
     {
         static readonly string[] glyphs = { "|<", "<<", "<", ">", ">>", ">|", "+", "-", "e", "ok", "x" };
         public ControlNavigator() { WrapContents = false; Height = 24; }
+        internal ControlNavigator(NavigatorButtons buttons) : this() { Buttons = buttons; }
         public NavigatorButtons Buttons { get; } = new NavigatorButtons();
         public NavigatorButtonsTextLocation TextLocation { get; set; }
         public Control NavigatableControl { get; set; }
@@ -1140,6 +1173,7 @@ namespace DevExpress.XtraEditors
         public DialogResult ShowDialog(Control owner, Rectangle bounds) { Show(owner, bounds); return DialogResult.OK; }
         public void Hide() { }
         public void Close() { }
+        public void Close(DialogResult result) => Close();
         public void BeginInit() { }
         public void EndInit() { }
     }
@@ -1199,6 +1233,8 @@ namespace DevExpress.Utils.Html
         public void SetDisplay(Internal.CssDisplay value) => Display = value;
         public void SetVisibility(Internal.CssVisibility value) => Visibility = value;
         public void SetForeColor(Color value) => ForeColor = value;
+        public Dictionary<string, string> Properties { get; } = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase);
+        public void SetProperty(string name, string value) => Properties[name] = value;
         public void Reset(CssStyle style) { if (style == null) return; Display = style.Display; Visibility = style.Visibility; ForeColor = style.ForeColor; }
     }
     public class DxHtmlElementEventArgs : EventArgs

@@ -488,7 +488,7 @@ namespace DevExpress.XtraEditors.Repository
 
     public class RepositoryItemTreeListLookUpEdit : RepositoryItemLookUpEditBase
     {
-        public XtraTreeList.TreeList TreeList { get; } = new XtraTreeList.TreeList();
+        public XtraTreeList.TreeList TreeList { get; set; } = new XtraTreeList.TreeList();
         public override BaseEdit CreateEditor() => new TreeListLookUpEdit();
     }
 
@@ -511,6 +511,8 @@ namespace DevExpress.XtraEditors.Repository
 
     public class RepositoryItemTimeEdit : RepositoryItemButtonEdit
     {
+        public PopupBorderStyles PopupBorderStyle { get; set; }
+        public KeyShortcut CloseUpKey { get; set; } = KeyShortcut.Empty;
         public override BaseEdit CreateEditor() => new TimeEdit();
     }
 
@@ -605,6 +607,8 @@ namespace DevExpress.XtraEditors.Repository
         public bool ShowCameraMenuItem { get; set; }
         public CameraMenuItemVisibility ShowCameraMenuItemVisibility { get; set; }
         public bool ShowMenu { get; set; } = true;
+        // The row height a grid gives cells edited by this item.
+        public int CustomHeight { get; set; }
         public override BaseEdit CreateEditor() => new PictureEdit();
     }
 
@@ -654,6 +658,8 @@ namespace DevExpress.XtraEditors.Repository
     public class RepositoryItemZoomTrackBar : RepositoryItemTrackBar
     {
         public int Middle { get; set; } = 5;
+        public VertAlignment Alignment { get; set; }
+        public bool AllowFocused { get; set; } = true;
         public ScrollThumbStyle ScrollThumbStyle { get; set; }
         public override BaseEdit CreateEditor() => new ZoomTrackBarControl();
     }

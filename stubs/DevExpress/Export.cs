@@ -61,7 +61,7 @@ namespace DevExpress.Export.Xl
         public bool IsEmpty => Value == null;
     }
     public class XlCellRange { public int FirstRow, LastRow, FirstColumn, LastColumn; }
-    public class XlDocumentOptions { public CultureInfo Culture { get; set; } = CultureInfo.CurrentCulture; }
+    public class XlDocumentOptions { public CultureInfo Culture { get; set; } = CultureInfo.CurrentCulture; public int MaxRowCount { get; internal set; } = 1048576; }
     public class XlSheetViewOptions { public bool ShowRowColumnHeaders { get; set; } = true; public bool ShowGridLines { get; set; } = true; }
 
     public interface IXlCell : IDisposable { XlVariantValue Value { get; set; } void ApplyFormatting(XlCellFormatting formatting); }
@@ -105,7 +105,7 @@ namespace DevExpress.Export.Xl
         class Document : IXlDocument
         {
             readonly XlDocumentFormat format; readonly Stream stream; readonly List<Sheet> sheets = new List<Sheet>();
-            public Document(XlDocumentFormat format, Stream stream) { this.format = format; this.stream = stream; }
+            public Document(XlDocumentFormat format, Stream stream) { this.format = format; this.stream = stream; Options.MaxRowCount = format == XlDocumentFormat.Xls ? 65536 : format == XlDocumentFormat.Csv ? int.MaxValue : 1048576; }
             public XlDocumentOptions Options { get; } = new XlDocumentOptions();
             public IXlSheet CreateSheet() { var s = new Sheet { Name = "Sheet" + (sheets.Count + 1) }; sheets.Add(s); return s; }
             string Text(Sheet sheet, Cell c, int col)
@@ -146,6 +146,20 @@ namespace DevExpress.Skins
         public static void EnableFormSkins() => AllowFormSkins = true;
         public static void EnableFormSkinsIfNotVista() => AllowFormSkins = true;
         public static void DisableFormSkins() => AllowFormSkins = false;
+    }
+
+    // Without skins every element is painted in the system colours, so a skin colour is the colour asked for.
+    public class SkinColor { public Color BackColor { get; set; } = SystemColors.Control; public Color ForeColor { get; set; } = SystemColors.ControlText; }
+    public class SkinElement { public SkinColor Color { get; } = new SkinColor(); }
+    public class Skin
+    {
+        public SkinElement this[string elementName] => new SkinElement();
+        public Color TranslateColor(Color color) => color;
+    }
+    public static class CommonSkins
+    {
+        public const string SkinForm = "Form";
+        public static Skin GetSkin(LookAndFeel.UserLookAndFeel lookAndFeel) => new Skin();
     }
 }
 

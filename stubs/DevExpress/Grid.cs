@@ -94,22 +94,14 @@ namespace DevExpress.XtraGrid
         public GridGroupSummaryItem Add(SummaryItemType type, string fieldName, GridColumn column, string displayFormat) { var i = new GridGroupSummaryItem(type, fieldName, column, displayFormat); Add(i); return i; }
     }
 
-    public class NavigatorButton { public bool Visible { get; set; } = true; public bool Enabled { get; set; } = true; public string Hint { get; set; } }
-    public class EmbeddedNavigatorButtons
+    // The record buttons under the grid (UseEmbeddedNavigator); a click that ButtonClick leaves unhandled acts on the main view.
+    public class EmbeddedNavigator
     {
-        public NavigatorButton Append { get; } = new NavigatorButton();
-        public NavigatorButton Remove { get; } = new NavigatorButton();
-        public NavigatorButton Edit { get; } = new NavigatorButton();
-        public NavigatorButton EndEdit { get; } = new NavigatorButton();
-        public NavigatorButton CancelEdit { get; } = new NavigatorButton();
-        public NavigatorButton First { get; } = new NavigatorButton();
-        public NavigatorButton Last { get; } = new NavigatorButton();
-        public NavigatorButton Next { get; } = new NavigatorButton();
-        public NavigatorButton Prev { get; } = new NavigatorButton();
-        public NavigatorButton NextPage { get; } = new NavigatorButton();
-        public NavigatorButton PrevPage { get; } = new NavigatorButton();
+        public XtraEditors.NavigatorButtons Buttons { get; } = new XtraEditors.NavigatorButtons();
+        public string TextStringFormat { get; set; }
+        public event XtraEditors.NavigatorButtonClickEventHandler ButtonClick;
+        internal bool RaiseButtonClick(object sender, XtraEditors.NavigatorButton button) { var e = new XtraEditors.NavigatorButtonClickEventArgs(button); ButtonClick?.Invoke(sender, e); return e.Handled; }
     }
-    public class EmbeddedNavigator { public EmbeddedNavigatorButtons Buttons { get; } = new EmbeddedNavigatorButtons(); public string TextStringFormat { get; set; } }
 
     public class ViewRepositoryCollection : List<BaseView>
     {
@@ -126,7 +118,7 @@ namespace DevExpress.XtraGrid
     public class GridLevelTree : GridLevelNode { }
 
     // The grid: a DataGridView that its main view fills and drives.
-    public class GridControl : UserControl, ISupportInitialize
+    public class GridControl : UserControl, ISupportInitialize, XtraPrinting.IPrintable
     {
         public const int InvalidRowHandle = int.MinValue;
         public const int NewItemRowHandle = int.MinValue + 1;
@@ -180,6 +172,29 @@ namespace DevExpress.XtraGrid
         public event ViewOperationEventHandler ViewRegistered;
         public event ViewOperationEventHandler ViewRemoved;
         public void ForceInitialize() => mainView?.Bind();
+        protected override void OnCreateControl()
+        {
+            base.OnCreateControl();
+            if (!UseEmbeddedNavigator || Controls.OfType<XtraEditors.ControlNavigator>().Any()) return;
+            var nav = new XtraEditors.ControlNavigator(EmbeddedNavigator.Buttons) { Dock = DockStyle.Bottom };
+            nav.ButtonClick += (s, e) => { if (!EmbeddedNavigator.RaiseButtonClick(this, e.Button) && mainView is ColumnView v) NavigatorAction(v, e.Button.ButtonType); };
+            Controls.Add(nav);
+        }
+        static void NavigatorAction(ColumnView v, XtraEditors.NavigatorButtonType type)
+        {
+            switch (type)
+            {
+                case XtraEditors.NavigatorButtonType.First: v.MoveFirst(); break;
+                case XtraEditors.NavigatorButtonType.Prev: case XtraEditors.NavigatorButtonType.PrevPage: v.MovePrev(); break;
+                case XtraEditors.NavigatorButtonType.Next: case XtraEditors.NavigatorButtonType.NextPage: v.MoveNext(); break;
+                case XtraEditors.NavigatorButtonType.Last: v.MoveLast(); break;
+                case XtraEditors.NavigatorButtonType.Append: v.AddNewRow(); break;
+                case XtraEditors.NavigatorButtonType.Remove: v.DeleteSelectedRows(); break;
+                case XtraEditors.NavigatorButtonType.Edit: v.ShowEditor(); break;
+                case XtraEditors.NavigatorButtonType.EndEdit: v.UpdateCurrentRow(); break;
+                case XtraEditors.NavigatorButtonType.CancelEdit: v.CancelUpdateCurrentRow(); break;
+            }
+        }
         public void RefreshDataSource() => mainView?.RefreshData();
         public void BeginUpdate() => initCount++;
         public void EndUpdate() { if (initCount > 0) initCount--; if (initCount == 0) mainView?.Bind(); }
@@ -295,6 +310,7 @@ namespace DevExpress.XtraGrid.Columns
         internal GridColumnCollection(ColumnView view) { this.view = view; }
         protected override void OnChanged() { foreach (var c in this) c.View = view; view.OnColumnsChanged(); }
         public void AddRange(GridColumn[] columns) { BeginUpdate(); foreach (var c in columns) Add(c); EndUpdate(); }
+        public GridColumn Add() { var c = new GridColumn(); Add(c); return c; }
         public GridColumn AddField(string fieldName) { var c = new GridColumn { FieldName = fieldName, Caption = fieldName, Name = "col" + fieldName }; Add(c); return c; }
         public GridColumn AddVisible(string fieldName) { var c = AddField(fieldName); c.Visible = true; return c; }
         public GridColumn AddVisible(string fieldName, string caption) { var c = AddVisible(fieldName); c.Caption = caption; return c; }
@@ -498,6 +514,7 @@ namespace DevExpress.XtraGrid.Views.Base
     public class ColumnViewOptionsFilter
     {
         public bool UseNewCustomFilterDialog { get; set; }
+        public DefaultBoolean AllowAutoFilterConditionChange { get; set; }
         public bool AllowFilterEditor { get; set; } = true;
         public bool AllowColumnMRUFilterList { get; set; } = true;
         public bool AllowMRUFilterList { get; set; } = true;
@@ -582,6 +599,9 @@ namespace DevExpress.XtraGrid.Views.Base
         public virtual void SaveLayoutToStream(Stream stream) { }
         public virtual void RestoreLayoutFromXml(string path) { }
         public virtual void RestoreLayoutFromStream(Stream stream) { }
+        public virtual void SaveLayoutToStream(Stream stream, OptionsLayoutBase options) => SaveLayoutToStream(stream);
+        public virtual void RestoreLayoutFromStream(Stream stream, OptionsLayoutBase options) => RestoreLayoutFromStream(stream);
+        public void ExportToPdf(string path, XtraPrinting.PdfExportOptions options) => ExportToPdf(path);
         public virtual void ExportToXlsx(string path) { }
         public virtual void ExportToXlsx(Stream stream) { }
         public virtual void ExportToXls(string path) { }

@@ -454,9 +454,11 @@ namespace DevExpress.XtraGrid.Views.Base
         internal void BestFitColumn(GridColumn c) { if (c.GridColumnObject != null && Grid != null) { Grid.AutoResizeColumn(c.GridColumnObject.Index, DataGridViewAutoSizeColumnMode.AllCells); c.WidthSilently(c.GridColumnObject.Width); } }
         public List<GridColumn> VisibleColumns => Columns.Where(c => c.Visible).OrderBy(c => c.VisibleIndex).ToList();
         public override void SaveLayoutToXml(string path) { using (var f = File.Create(path)) SaveLayoutToStream(f); }
-        public override void SaveLayoutToStream(Stream stream)
+        public override void SaveLayoutToStream(Stream stream) => SaveLayoutToStream(stream, OptionsLayout);
+        // The layout carries the version of the options given.
+        public override void SaveLayoutToStream(Stream stream, OptionsLayoutBase options)
         {
-            var x = new XElement("Layout", new XAttribute("Version", OptionsLayout.LayoutVersion ?? ""), new XAttribute("Filter", filter),
+            var x = new XElement("Layout", new XAttribute("Version", (options ?? OptionsLayout).LayoutVersion ?? ""), new XAttribute("Filter", filter),
                 Columns.Select(c => new XElement("Column", new XAttribute("Name", c.Name ?? ""), new XAttribute("FieldName", c.FieldName ?? ""), new XAttribute("VisibleIndex", c.VisibleIndex), new XAttribute("Width", c.Width), new XAttribute("SortOrder", c.SortOrder), new XAttribute("GroupIndex", c.GroupIndex))));
             x.Save(stream);
         }

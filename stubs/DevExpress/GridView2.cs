@@ -124,6 +124,7 @@ namespace DevExpress.XtraGrid.Views.Grid
         public bool ShowGroupSortSummaryItems { get; set; } = true;
         public bool ShowGroupSummaryEditorItem { get; set; }
         public bool ShowAutoFilterRowItem { get; set; } = true;
+        public DefaultBoolean ShowAddNewSummaryItem { get; set; }
     }
     public class GridOptionsBehavior : ColumnViewOptionsBehavior { }
     public class GridOptionsSelection : ColumnViewOptionsSelection { }
@@ -193,7 +194,8 @@ namespace DevExpress.XtraGrid.Views.Grid
             if (Appearance.Row.Options.UseBackColor) g.DefaultCellStyle.BackColor = Appearance.Row.BackColor;
             if (Appearance.Row.Options.UseFont && Appearance.Row.Font != null) g.DefaultCellStyle.Font = Appearance.Row.Font;
             if (OptionsView.EnableAppearanceEvenRow && Appearance.EvenRow.Options.UseBackColor) g.AlternatingRowsDefaultCellStyle.BackColor = Appearance.EvenRow.BackColor;
-            if (RowHeight > 0) g.RowTemplate.Height = RowHeight;
+            var editHeight = Columns.Where(c => c.Visible).Select(c => (c.ColumnEdit as XtraEditors.Repository.RepositoryItemPictureEdit)?.CustomHeight ?? 0).DefaultIfEmpty(0).Max();
+            if (RowHeight > 0 || editHeight > 0) g.RowTemplate.Height = Math.Max(RowHeight, editHeight);
         }
         void OptionsBehaviorCopy(ColumnViewOptionsBehavior b) { base.OptionsBehavior.Editable = b.Editable; base.OptionsBehavior.ReadOnly = b.ReadOnly; base.OptionsBehavior.AutoPopulateColumns = b.AutoPopulateColumns; }
         protected override void RaiseRowStyles(int rowHandle, GridColumn column, AppearanceObject appearance)
@@ -259,13 +261,13 @@ namespace DevExpress.XtraGrid.Views.Grid.ViewInfo
         public bool InFilterPanel => false;
         public bool InGroupPanel => false;
         public bool InFooter => false;
-        public bool IsValid => HitTest != GridHitTest.None;
+        public override bool IsValid => HitTest != GridHitTest.None;
     }
 }
 
 namespace DevExpress.XtraGrid.Views.Base.ViewInfo
 {
-    public class BaseHitInfo { }
+    public class BaseHitInfo { public virtual bool IsValid => false; }
 }
 
 namespace DevExpress.XtraGrid.Menu

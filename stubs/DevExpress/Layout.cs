@@ -117,6 +117,13 @@ namespace DevExpress.XtraLayout
         public BaseLayoutItem FindByName(string name) => this.FirstOrDefault(i => i.Name == name);
     }
 
+    // Every item of a layout control, groups' items included.
+    public class ReadOnlyItemCollection : List<BaseLayoutItem>
+    {
+        internal ReadOnlyItemCollection(IEnumerable<BaseLayoutItem> items) : base(items) { }
+        public BaseLayoutItem FindByName(string name) => this.FirstOrDefault(i => i.Name == name);
+    }
+
     public class LayoutControlGroup : BaseLayoutItem, ISupportInitialize
     {
         public LayoutControlGroup() { Items = new LayoutItemCollection(this); }
@@ -160,7 +167,7 @@ namespace DevExpress.XtraLayout
         public OptionsView OptionsView { get; } = new OptionsView();
         public object StyleController { get; set; }
         public LookAndFeel.UserLookAndFeel LookAndFeel { get; } = new LookAndFeel.UserLookAndFeel();
-        public IEnumerable<BaseLayoutItem> Items => root == null ? Enumerable.Empty<BaseLayoutItem>() : Flatten(root);
+        public ReadOnlyItemCollection Items => new ReadOnlyItemCollection(root == null ? Enumerable.Empty<BaseLayoutItem>() : Flatten(root));
         static IEnumerable<BaseLayoutItem> Flatten(LayoutControlGroup g) { foreach (var i in g.Items) { yield return i; if (i is LayoutControlGroup sg) foreach (var x in Flatten(sg)) yield return x; } }
         public LayoutControlItem GetItemByControl(Control control) => root?.AllControlItems.FirstOrDefault(i => i.Control == control);
         public void BeginUpdate() => initCount++;

@@ -33,6 +33,7 @@ namespace DevExpress.XtraPivotGrid
         public object[] ValuesIncluded { get => FilterType == PivotFilterType.Included ? Values : new object[0]; set { FilterType = PivotFilterType.Included; Values = value ?? new object[0]; } }
         public void Clear() { Values = new object[0]; FilterType = PivotFilterType.Excluded; }
         public bool HasFilter => Values.Length > 0;
+        public int Count => Values.Length;
         internal bool Allows(object v) { if (Values.Length == 0) return true; bool inList = Values.Any(x => Equals(Convert.ToString(x), Convert.ToString(v))); return FilterType == PivotFilterType.Excluded ? !inList : inList; }
     }
     public class PivotGridFieldOptions { public bool ShowInCustomizationForm { get; set; } = true; public bool ShowUnboundExpressionMenu { get; set; } public bool AllowEdit { get; set; } = true; public bool AllowDrag { get; set; } = true; public bool AllowFilter { get; set; } = true; public bool ShowGrandTotal { get; set; } = true; public bool ShowTotals { get; set; } = true; }
@@ -160,14 +161,14 @@ namespace DevExpress.XtraPivotGrid
     public class PivotGridPrefilter { public bool Enabled { get; set; } = true; public string CriteriaString { get; set; } = ""; public List<string> PrefilterColumnNames { get; } = new List<string>(); }
     public class PivotGridOptionsView { public bool ShowFilterHeaders { get; set; } = true; public bool ShowRowGrandTotals { get; set; } = true; public bool ShowColumnGrandTotals { get; set; } = true; public bool ShowColumnTotals { get; set; } = true; public bool ShowRowTotals { get; set; } = true; public bool ShowDataHeaders { get; set; } = true; public bool ShowColumnHeaders { get; set; } = true; public bool ShowRowHeaders { get; set; } = true; }
     public class PivotGridOptionsBehavior { public bool UseAsyncMode { get; set; } public bool BestFitOnEnterKey { get; set; } }
-    public class PivotGridOptionsChartDataSource { public int MaxAllowedPointCountInSeries { get; set; } public int MaxAllowedSeriesCount { get; set; } public bool SelectionOnly { get; set; } = true; public bool ProvideDataByColumns { get; set; } = true; public bool ProvideColumnTotals { get; set; } public bool AutoTransposeChart { get; set; } }
-    public class PivotGridOptionsCustomization { public bool AllowFilterInCustomizationForm { get; set; } = true; public bool AllowSortInCustomizationForm { get; set; } = true; public bool CustomizationFormSearchBoxVisible { get; set; } public Customization.CustomizationFormStyle CustomizationFormStyle { get; set; } }
+    public class PivotGridOptionsChartDataSource { public int MaxAllowedPointCountInSeries { get; set; } public int MaxAllowedSeriesCount { get; set; } public bool SelectionOnly { get; set; } = true; public bool ProvideDataByColumns { get; set; } = true; public bool ProvideColumnTotals { get; set; } public bool ProvideColumnGrandTotals { get; set; } public bool ProvideRowTotals { get; set; } public bool ProvideRowGrandTotals { get; set; } public bool AutoTransposeChart { get; set; } }
+    public class PivotGridOptionsCustomization { public bool AllowSortBySummary { get; set; } = true; public bool AllowFilterInCustomizationForm { get; set; } = true; public bool AllowSortInCustomizationForm { get; set; } = true; public bool CustomizationFormSearchBoxVisible { get; set; } public Customization.CustomizationFormStyle CustomizationFormStyle { get; set; } }
     public class PivotGridOptionsData { public DataFieldUnboundExpressionMode DataFieldUnboundExpressionMode { get; set; } public PivotDataProcessingEngine DataProcessingEngine { get; set; } }
     public class PivotGridOptionsFilterPopup { public FilterPopupToolbarButtons ToolbarButtons { get; set; } = FilterPopupToolbarButtons.All; }
     public class PivotGridOptionsLayout : OptionsLayoutGrid { public bool StoreLayoutOptions { get; set; } = true; }
     public class PivotGridOptionsMenu { public bool EnableFormatRulesMenu { get; set; } public bool EnableFieldValueMenu { get; set; } = true; public bool EnableHeaderMenu { get; set; } = true; }
     public class PivotGridOptionsSelection { public bool MultiSelect { get; set; } = true; }
-    public class PivotGridOptionsPrint { public DefaultBoolean MergeRowFieldValues { get; set; } public DefaultBoolean MergeColumnFieldValues { get; set; } }
+    public class PivotGridOptionsPrint { public bool PrintHeadersOnEveryPage { get; set; } public DefaultBoolean MergeRowFieldValues { get; set; } public DefaultBoolean MergeColumnFieldValues { get; set; } }
 
     public class PivotGridCells
     {
@@ -184,7 +185,7 @@ namespace DevExpress.XtraPivotGrid
     }
 
     // Groups the source rows by the row fields, spreads the column field values across, and shows the data fields' summaries.
-    public class PivotGridControl : Control, ISupportInitialize
+    public class PivotGridControl : Control, ISupportInitialize, XtraPrinting.IPrintable
     {
         internal readonly DataGridView Grid = new DataGridView { Dock = DockStyle.Fill, ReadOnly = true, AllowUserToAddRows = false, AllowUserToDeleteRows = false, RowHeadersVisible = false, BackgroundColor = SystemColors.Window };
         object dataSource; int updateCount; List<object> rows = new List<object>();
@@ -327,7 +328,13 @@ namespace DevExpress.XtraPivotGrid
             PopupMenuShowing?.Invoke(this, args);
             if (args.Allow && menu.Items.Count > 0) menu.ShowPopup(Grid, e.Location);
         }
-        public void ShowUnboundExpressionEditor(PivotGridField field) { }
+        // Asks for the field's expression; false when the user cancels or leaves it empty.
+        public bool ShowUnboundExpressionEditor(PivotGridField field)
+        {
+            var text = Microsoft.VisualBasic.Interaction.InputBox("Expression:", field.Caption, field.UnboundExpression);
+            if (string.IsNullOrEmpty(text)) return false;
+            field.UnboundExpression = text; RefreshData(); return true;
+        }
         public void FieldsCustomization() { }
         public void FieldsCustomization(Control parent) { }
         public void HideCustomization() { }

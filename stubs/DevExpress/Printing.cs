@@ -1,4 +1,4 @@
-// Stand-in for DevExpress XtraPrinting export options (PDF, XLS, XLSX, CSV, text, HTML) taken by grid, chart and pivot export.
+// Stand-in for DevExpress XtraPrinting export options (PDF, XLS, XLSX, CSV, text, HTML) taken by grid, chart and pivot export, and the printable interfaces that grid and pivot carry.
 using System;
 using System.ComponentModel;
 using System.Drawing;
@@ -7,6 +7,8 @@ using System.Windows.Forms;
 
 namespace DevExpress.XtraPrinting
 {
+    public interface IBasePrintable { }
+    public interface IPrintable : IBasePrintable { }
     public enum PdfJpegImageQuality { Lowest, Low, Medium, High, Highest }
     public enum TextExportMode { Value, Text }
     public enum XlsExportMode { SingleFile, SingleFilePageByPage, DifferentFiles }

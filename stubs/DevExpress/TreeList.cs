@@ -218,7 +218,7 @@ namespace DevExpress.XtraTreeList
     {
         public CellValueChangedEventArgs(TreeListColumn column, TreeListNode node, object value) : base(node) { Column = column; Value = value; }
         public TreeListColumn Column { get; }
-        public object Value { get; }
+        public object Value { get; set; }
     }
     public delegate void CellValueChangedEventHandler(object sender, CellValueChangedEventArgs e);
 
@@ -307,6 +307,10 @@ namespace DevExpress.XtraTreeList
         void SetFocused(TreeListNode node) { if (node == focused) return; var old = focused; focused = node; FocusedNodeChanged?.Invoke(this, new FocusedNodeChangedEventArgs(old, node)); }
         public TreeListNode AppendNode(object nodeData, TreeListNode parentNode) => AppendNode(nodeData, parentNode, null);
         public TreeListNode AppendNode(object nodeData, int parentNodeId) => AppendNode(nodeData, FindNodeByID(parentNodeId));
+        public TreeListNode AppendNode(object nodeData, int parentNodeId, int imageIndex, int selectImageIndex, int stateImageIndex)
+        {
+            var n = AppendNode(nodeData, parentNodeId); n.ImageIndex = imageIndex; n.SelectImageIndex = selectImageIndex; n.StateImageIndex = stateImageIndex; return n;
+        }
         public TreeListNode AppendNode(object nodeData, TreeListNode parentNode, object tag)
         {
             var node = new TreeListNode(this, parentNode) { Tag = tag, Id = nextId++ };
@@ -396,7 +400,10 @@ namespace DevExpress.XtraTreeList
         internal void RefreshTexts() { foreach (var n in NodesIterator.All) RefreshNode(n); }
         public void SetNodeValue(TreeListNode node, TreeListColumn column, object value)
         {
-            CellValueChanging?.Invoke(this, new CellValueChangedEventArgs(column, node, value));
+            // A CellValueChanging handler may replace the value.
+            var e = new CellValueChangedEventArgs(column, node, value);
+            CellValueChanging?.Invoke(this, e);
+            value = e.Value;
             node.SetValue(column, value);
             CellValueChanged?.Invoke(this, new CellValueChangedEventArgs(column, node, value));
         }

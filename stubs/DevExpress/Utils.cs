@@ -205,13 +205,33 @@ namespace DevExpress.Utils
         public ImageCollectionStreamer(object collection) { }
     }
 
+    // The images of an ImageCollection. Images whose art is not shipped (the designer names them by
+    // SetKeyName after loading an image stream) are blank placeholders.
+    public class ImageCollectionImages : IEnumerable
+    {
+        readonly ImageList list;
+        internal ImageCollectionImages(ImageList list) { this.list = list; }
+        public int Count => list.Images.Count;
+        public Image this[int index] => list.Images[index];
+        public Image this[string key] => list.Images[key];
+        public void Add(Image image) => list.Images.Add(image);
+        public void Remove(Image image) { int i = IndexOf(image); if (i >= 0) list.Images.RemoveAt(i); }
+        int IndexOf(Image image) { for (int i = 0; i < list.Images.Count; i++) if (ReferenceEquals(list.Images[i], image)) return i; return -1; }
+        public void SetKeyName(int index, string name)
+        {
+            while (list.Images.Count <= index) list.Images.Add(new Bitmap(Math.Max(1, list.ImageSize.Width), Math.Max(1, list.ImageSize.Height)));
+            list.Images.SetKeyName(index, name);
+        }
+        public IEnumerator GetEnumerator() => list.Images.GetEnumerator();
+    }
+
     // Images by index and key, held in an ImageList.
     public class ImageCollection : Component, ISupportInitialize
     {
         readonly ImageList list = new ImageList { ColorDepth = ColorDepth.Depth32Bit };
         public ImageCollection() { }
         public ImageCollection(IContainer container) { container?.Add(this); }
-        public ImageList.ImageCollection Images => list.Images;
+        public ImageCollectionImages Images => new ImageCollectionImages(list);
         public Size ImageSize { get => list.ImageSize; set => list.ImageSize = value; }
         public ImageCollectionStreamer ImageStream { get; set; }
         public ImageList ImageList => list;

@@ -1,5 +1,5 @@
 Imports DorleZa.BusinessObjects.Packing
-Imports DorleZa.BusinessObjects.Packing.IPrintingStationAreaCacheLookupService
+Imports PrintingStationAreaCacheItem = DorleZa.BusinessObjects.Packing.IPrintingStationAreaCacheLookupService.PrintingStationAreaCacheItem
 Imports DorleZa.Interfaces.Enumerators
 Imports Torvovia.Core
 Imports Torvovia.Interfaces

@@ -1,4 +1,4 @@
-Imports DorleZa.BusinessObjects.Packing.IPrintingStationAreaCacheLookupService
+Imports PrintingStationAreaCacheItem = DorleZa.BusinessObjects.Packing.IPrintingStationAreaCacheLookupService.PrintingStationAreaCacheItem
 Imports DorleZa.Models
 Imports Torvovia.Core
 Imports Torvovia.Interfaces

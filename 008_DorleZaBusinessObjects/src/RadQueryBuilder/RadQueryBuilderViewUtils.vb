@@ -1,16 +1,16 @@
 Imports Torvovia.Core
 Namespace RadQueryBuilder
-Public Module RadQueryBuilderViewUtils
+Public NotInheritable Class RadQueryBuilderViewUtils
 
     ''' <summary>
     ''' Entry point that wraps a view object in its query builder.
     ''' </summary>
-    Public Function BuildQuery(ByVal viewObject As BaseViewObject) As RadQueryBuilderViewObjects
+    Public Shared Function BuildQuery(ByVal viewObject As BaseViewObject) As RadQueryBuilderViewObjects
 
         Return New RadQueryBuilderViewObjects(viewObject)
 
     End Function
 
-End Module
+End Class
 
 End Namespace

@@ -30,7 +30,7 @@ Namespace BusinessCentral
         ''' empty sequence.
         ''' </summary>
         Private Property RequiredFacilities As ILookup(Of String, DataRow)
-        Private Property Vendors As ILookup(Of String, Vendor)
+        Private Property Vendors As ILookup(Of String, Json.Vendor)
         Private Property Items As ILookup(Of String, Item)
 
         ''' <summary>
@@ -497,7 +497,7 @@ Namespace BusinessCentral
             Return results
         End Function
 
-        Async Function FetchVendors() As Task(Of List(Of Vendor))
+        Async Function FetchVendors() As Task(Of List(Of Json.Vendor))
             Dim vendorGroups = Me.FetchPackagingSupplierPostingGroups
             ' With no mapped posting groups, the import fails before any vendor request is sent.
             If vendorGroups.Count = 0 Then
@@ -516,13 +516,13 @@ Namespace BusinessCentral
                 End If
             Next
 
-            Dim results As New List(Of Vendor)
-            Dim batchData As New List(Of Vendor)
+            Dim results As New List(Of Json.Vendor)
+            Dim batchData As New List(Of Json.Vendor)
 
             Do
                 ' The filter carries no leading "?" here, unlike the other fetches, so it is added
                 ' in the URL. The check above guarantees the filter is not empty.
-                Dim result = Await Me.SendTypedGet(Of List(Of Vendor))($"vendors?{filter}&$top=100&$skip={results.Count}", Me._cancellationToken)
+                Dim result = Await Me.SendTypedGet(Of List(Of Json.Vendor))($"vendors?{filter}&$top=100&$skip={results.Count}", Me._cancellationToken)
                 If Not result.Result.IsSuccessful Then
                     Throw New MethodResultException(result.Result)
                 Else

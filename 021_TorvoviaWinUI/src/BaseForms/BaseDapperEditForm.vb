@@ -446,6 +446,12 @@ Public Class BaseDapperEditForm
    Private mDefaultValues As List(Of DefaultValue)
 
 
+   ''' <summary>
+   ''' The list grid the form was opened from.
+   ''' </summary>
+   <System.ComponentModel.Browsable(False)>
+   Public Property SourceGridView As DevExpress.XtraGrid.Views.Grid.GridView
+
    Public Property DefaultValues As List(Of DefaultValue)
       Get
          Return mDefaultValues

@@ -731,7 +731,7 @@ Public Class BaseForm
 
 #Region "SysArgs Helpers"
 
-    Public Sub RestoreFormWindowState() Implements IGenericUI.RestoreFormWindowState
+    Public Sub RestoreFormWindowState()
         ' Delegate to the static implementation
         UIHelper.RestoreFormWindowState(Me)
 
@@ -798,7 +798,7 @@ Public Class BaseForm
         End If
     End Sub
 
-    Public Overridable Sub WalkObjects() Implements IGenericUI.WalkObjects
+    Public Overridable Sub WalkObjects()
         ' mSysArgs must be set for the walk to run, although the walk itself goes through
         ' gRadBaseFormManager.SysArgs. IsTranslationOn relies on this check, because it reads
         ' mSysArgs without a null test.
@@ -862,7 +862,7 @@ Public Class BaseForm
         TranslatorEnglishWordsCache.Add(text)
     End Sub
 
-    Public Overridable ReadOnly Property SingleInstanceFormArgs As String Implements IGenericUI.SingleInstanceFormArgs
+    Public Overridable ReadOnly Property SingleInstanceFormArgs As String
         Get
             Return String.Empty
         End Get

@@ -24,7 +24,7 @@ Public Partial Class BaseLayoutEditForm : Inherits BaseForm
 
   Private mIsLoading As Boolean
   Private mIsClosing As Boolean 'flag to show form is in the process of closing
-  Protected mDataObject As IDataObject
+  Protected mDataObject As Interfaces.IDataObject
   Private _Id As Object
 
   Public Overridable Property Id As Object

@@ -82,7 +82,7 @@ End Sub
 
   
     Private Sub BaseListForm_Load(sender As Object, e As System.EventArgs) Handles Me.Load
-        Me.BackColor = BaseForms.UIHelper.GetCurrentSkinColor
+        Me.BackColor = UIHelper.GetCurrentSkinColor
     End Sub
 End Class
 End Namespace

@@ -122,7 +122,7 @@ Public Class BaseSplashScreenForm
             With LblApplicationTitle
                 ' Len treats Nothing as empty, so Nothing and "" both fall back to ProductName.
                 If Len(value) = 0 Then
-                    .Text = Application.ProductName
+                    .Text = System.Windows.Forms.Application.ProductName
                 Else
                     .Text = value
                 End If

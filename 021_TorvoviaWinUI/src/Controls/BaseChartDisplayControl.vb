@@ -20,25 +20,24 @@ Imports DevExpress.XtraEditors.Controls
 Imports DevExpress.XtraEditors.DXErrorProvider
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
-Imports Torvovia.WinUI.Interfaces
 
 Namespace Controls
 <ComponentModel.ToolboxItem(False)>
 Partial Public Class BaseChartDisplayControl
     Inherits DevExpress.XtraEditors.XtraUserControl
-    Implements Torvovia.WinUI.Interfaces.IHostChartViewControls
+    Implements IHostChartViewControls
     Const EXPORT_FORMAT_IMAGE As String = "Image|*.bmp;*.gif;*.png;*.jpg;*.jpeg"
     Const EXPORT_FORMAT_PDF As String = "PDF Format (*.pdf)|*.pdf"
     Const EXPORT_FORMAT_EXCEL As String = "Excel (*.xls)|*.xls"
-    Public Event LayoutChanged(sender As Object, e As Torvovia.WinUI.Controls.LayoutChangedEventArgs)
+    Public Event LayoutChanged(sender As Object, e As LayoutChangedEventArgs)
 
-    Private mChartView As Interfaces.IDisplayChart
+    Private mChartView As IDisplayChart
     Private mShowNavBar As Boolean = False
     Private mShowToolBar As Boolean = True
     Private mSysArgs As Torvovia.Interfaces.ISystemArguments
     Private mUIUpdateCount As Integer
 
-    Public Sub New(chartView As Interfaces.IDisplayChart)
+    Public Sub New(chartView As IDisplayChart)
         InitializeComponent()
         mChartView = chartView
         Me.ChartTitle = chartView.ChartTitle
@@ -172,7 +171,7 @@ Partial Public Class BaseChartDisplayControl
                 pcl.Component = mChartView.Chart
                 ' The three strings fill the left, centre and right slots. Bracketed tokens are
                 ' filled in by the printing system.
-                Dim PageHeader As PageHeaderArea = New PageHeaderArea({"Printed On [Date Printed][Time Printed]", Me.ChartTitle, "Page [Page # of Pages #]"}, New System.Drawing.Font(Me.Font, Drawing.FontStyle.Bold), BrickAlignment.Center)
+                Dim PageHeader As PageHeaderArea = New PageHeaderArea({"Printed On [Date Printed][Time Printed]", Me.ChartTitle, "Page [Page # of Pages #]"}, New System.Drawing.Font(Me.Font, System.Drawing.FontStyle.Bold), BrickAlignment.Center)
                 Dim PageFooter As PageFooterArea = New PageFooterArea({"", "Page [Page # of Pages #]", "Printed By [User Name]"}, Me.Font, BrickAlignment.Center)
                 Dim PageHeaderFooter As New PageHeaderFooter(PageHeader, PageFooter)
                 pcl.PageHeaderFooter = PageHeaderFooter

@@ -1,7 +1,6 @@
 Imports DevExpress.XtraEditors
 Imports DevExpress.XtraPrinting
 Imports DevExpress.XtraPivotGrid
-Imports Torvovia.WinUI.Interfaces
 Imports Torvovia.WinUI.Helpers
 Imports Torvovia.Core
 Imports DevExpress.XtraGrid

@@ -1,4 +1,3 @@
-Imports Torvovia.WinUI.Interfaces
 Imports Torvovia.Interfaces
 Imports DevExpress.XtraGrid.Columns
 Imports DevExpress.XtraGrid.Views.Base
@@ -29,7 +28,7 @@ Public Class CustomGridControl
   Private Declare Function EmptyWorkingSet Lib "psapi.dll" (ByVal hProcess As IntPtr) As Long
   Private Declare Function SetProcessWorkingSetSize Lib "kernel32.dll" (ByVal process As IntPtr, ByVal minimumWorkingSetSize As Integer, ByVal maximumWorkingSetSize As Integer) As Integer
 
-  Public Event CustomizableObjectSelected(ByVal sender As Object, ByVal columnOrGridView As Object) Implements Torvovia.WinUI.Interfaces.IDisplayGrid.CustomizableObjectSelected
+  Public Event CustomizableObjectSelected(ByVal sender As Object, ByVal columnOrGridView As Object) Implements IDisplayGrid.CustomizableObjectSelected
   ''' <summary>
   ''' Raised after a column move, column resize, grouping or sorting; filtering does not raise it.
   ''' </summary>
@@ -61,7 +60,7 @@ Public Class CustomGridControl
   ''' </summary>
   Private ExportStart As Boolean
 
-  Public Property SysArgs As Torvovia.Interfaces.ISystemArguments Implements Torvovia.WinUI.Interfaces.IDisplayGrid.SysArgs
+  Public Property SysArgs As Torvovia.Interfaces.ISystemArguments Implements IDisplayGrid.SysArgs
     Get
       Return mSysArgs
     End Get
@@ -70,7 +69,7 @@ Public Class CustomGridControl
     End Set
   End Property
 
-  Public ReadOnly Property SupportsExportToImage As Boolean Implements Interfaces.IDisplayGrid.SupportsExportToImage
+  Public ReadOnly Property SupportsExportToImage As Boolean Implements IDisplayGrid.SupportsExportToImage
     Get
       Return False
     End Get
@@ -78,7 +77,7 @@ Public Class CustomGridControl
   ''' <summary>
   ''' Does nothing before Init, or when the host has no main menu.
   ''' </summary>
-  Public Sub SetCustomMenuVisibility(ByVal visible As Boolean) Implements Interfaces.IDisplayGrid.SetCustomMenuVisibility
+  Public Sub SetCustomMenuVisibility(ByVal visible As Boolean) Implements IDisplayGrid.SetCustomMenuVisibility
     'Must be called after the Init sub has been called
     If biGridOptions IsNot Nothing Then
       If visible Then
@@ -92,7 +91,7 @@ Public Class CustomGridControl
   ''' After this, the menu fields are Nothing, so SetCustomMenuVisibility and UpdateGridMenuOptions
   ''' do nothing.
   ''' </summary>
-  Public Sub ClosingControl() Implements Interfaces.IDisplayGrid.ClosingControl
+  Public Sub ClosingControl() Implements IDisplayGrid.ClosingControl
     Me.mSysArgs = Nothing
     CloseCustomMenuItems()
     RemoveColumnFormatMenuItemHandlers()
@@ -147,7 +146,7 @@ Public Class CustomGridControl
   ''' </summary>
   <System.ComponentModel.Browsable(False)> _
   <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> _
-  Public ReadOnly Property GridControl As System.Windows.Forms.Control Implements Torvovia.WinUI.Interfaces.IDisplayGrid.GridControl
+  Public ReadOnly Property GridControl As System.Windows.Forms.Control Implements IDisplayGrid.GridControl
     Get
       Return GridMain
     End Get
@@ -157,7 +156,7 @@ Public Class CustomGridControl
   ''' Moves this control into the host's container and fills it. The Grid Options menu is built
   ''' here.
   ''' </summary>
-  Public Sub Init(ByVal host As Torvovia.WinUI.Interfaces.IHostGridViewControls) Implements Torvovia.WinUI.Interfaces.IDisplayGrid.Init
+  Public Sub Init(ByVal host As IHostGridViewControls) Implements IDisplayGrid.Init
     Me.Parent = host.GridContainer
     Me.Dock = DockStyle.Fill
     SetupCustomMenuItems(host.BarManager)
@@ -250,7 +249,7 @@ Public Class CustomGridControl
   ''' Always clears first, so RestoreLayout("") acts as a plain reset. The early exits skip the
   ''' option re-apply, the menu refresh and AfterRestoreLayout.
   ''' </summary>
-  Public Sub RestoreLayout(ByVal layoutString As String) Implements Torvovia.WinUI.Interfaces.IDisplayGrid.RestoreLayout
+  Public Sub RestoreLayout(ByVal layoutString As String) Implements IDisplayGrid.RestoreLayout
     ClearLayout()
     ' Len of Nothing is 0 in VB, so a Nothing layout string is treated as empty too.
     If Len(Trim(layoutString)) = 0 Then Exit Sub
@@ -299,7 +298,7 @@ Public Class CustomGridControl
 
 
   <System.ComponentModel.DefaultValue("Grid Title")> _
-  Public Property TitleName As String Implements Torvovia.WinUI.Interfaces.IDisplayGrid.TitleName
+  Public Property TitleName As String Implements IDisplayGrid.TitleName
     Set(value As String)
       GridContainerPanel.Text = value
     End Set
@@ -320,7 +319,7 @@ Public Class CustomGridControl
 
   <System.ComponentModel.Browsable(False)> _
   <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> _
-  Public Property DataSource As Object Implements Torvovia.WinUI.Interfaces.IDisplayGrid.DataSource
+  Public Property DataSource As Object Implements IDisplayGrid.DataSource
     Set(value As Object)
       ' Order matters: the grid gets the data first because DoAutoPopulateFields reads DataSource
       ' back. Summary formats are set last, once the columns exist.
@@ -383,9 +382,9 @@ Public Class CustomGridControl
 
   Public Event ShowAutoFilterRowCheckedChanged()
 
-  Public Event ExportStarted() Implements Torvovia.WinUI.Interfaces.IDisplayGrid.ExportStarted
+  Public Event ExportStarted() Implements IDisplayGrid.ExportStarted
 
-  Public Event ExportEnded() Implements Torvovia.WinUI.Interfaces.IDisplayGrid.ExportEnded
+  Public Event ExportEnded() Implements IDisplayGrid.ExportEnded
 
   Private Sub BciShowAutoFilterRow_CheckedChanged(sender As Object, e As ItemClickEventArgs) Handles BciShowAutoFilterRow.CheckedChanged
     Try
@@ -413,7 +412,7 @@ Public Class CustomGridControl
   End Sub
 
   <System.ComponentModel.DefaultValue(True)> _
-  Public Property AutoPopulateFields As Boolean Implements Torvovia.WinUI.Interfaces.IDisplayGrid.AutoPopulateFields
+  Public Property AutoPopulateFields As Boolean Implements IDisplayGrid.AutoPopulateFields
     Get
       Return mAutoPopulateFields
     End Get
@@ -579,7 +578,7 @@ Public Class CustomGridControl
   ''' <summary>
   ''' A disabled filter returns an empty string even when filter criteria exist.
   ''' </summary>
-  Public Function GetFilterDescription() As String Implements Torvovia.WinUI.Interfaces.IDisplayGrid.GetFilterDescription
+  Public Function GetFilterDescription() As String Implements IDisplayGrid.GetFilterDescription
     If GridView.ActiveFilterEnabled Then
       Return GridView.ActiveFilterString
     Else
@@ -684,7 +683,7 @@ Public Class CustomGridControl
     End With
   End Sub
 
-  Public Sub ShowFieldChooser() Implements Torvovia.WinUI.Interfaces.IDisplayGrid.ShowFieldChooser
+  Public Sub ShowFieldChooser() Implements IDisplayGrid.ShowFieldChooser
     GvMain.ShowCustomization()
   End Sub
 
@@ -802,7 +801,7 @@ Public Class CustomGridControl
       popupMenu.Items.Add(miSubFormat)
 
       Dim tags = GridFormatHelper.GetFormatMenuItemTags(fieldName)
-      For Each tag In tags
+      For Each tag As GridFormatHelper.GridFormatFieldTag In tags
         AddColumnFormatMenu(miSubFormat, tag)
       Next
     Catch ex As Exception
@@ -854,7 +853,7 @@ Public Class CustomGridControl
   ''' <summary>
   ''' An empty file name means nothing is exported.
   ''' </summary>
-  Public Sub ExportToFile() Implements Torvovia.WinUI.Interfaces.IDisplayGrid.ExportToFile
+  Public Sub ExportToFile() Implements IDisplayGrid.ExportToFile
     Dim errMsg As String = String.Empty
 
     Dim fileName = ExporterFactory.PromptForExportFileName(FileHelper.GetSafeFileName(TitleName))

@@ -9,18 +9,18 @@ Namespace Controls
 <System.ComponentModel.ToolboxItem(False)> _
 Partial Public Class CustomPivotWithChartControl
     Inherits RsBaseControl
-    Implements Torvovia.WinUI.Interfaces.IDisplayGrid
+    Implements IDisplayGrid
     Implements ComponentModel.ISupportInitialize
 
-    Public Event CustomizableObjectSelected(sender As Object, obj As Object) Implements Torvovia.WinUI.Interfaces.IDisplayGrid.CustomizableObjectSelected
+    Public Event CustomizableObjectSelected(sender As Object, obj As Object) Implements IDisplayGrid.CustomizableObjectSelected
     Public Event LayoutChanged(sender As Object, e As LayoutChangedEventArgs)
     ''' <summary>
     ''' This event is raised only for LinqServerModeSource and IBindingList sources.
     ''' </summary>
     Public Event FieldListLoaded(ByRef columndata As DataTable)
 
-    Public Event ExportStarted As Interfaces.IDisplayGrid.ExportStartedEventHandler Implements Interfaces.IDisplayGrid.ExportStarted
-    Public Event ExportEnded As Interfaces.IDisplayGrid.ExportEndedEventHandler Implements Interfaces.IDisplayGrid.ExportEnded
+    Public Event ExportStarted As IDisplayGrid.ExportStartedEventHandler Implements IDisplayGrid.ExportStarted
+    Public Event ExportEnded As IDisplayGrid.ExportEndedEventHandler Implements IDisplayGrid.ExportEnded
 
     Private WithEvents mChartContainer As BaseChartDisplayControl
 
@@ -208,7 +208,7 @@ Partial Public Class CustomPivotWithChartControl
         RaiseEvent LayoutChanged(Me, New LayoutChangedEventArgs)
     End Sub
 
-    Public Property SysArgs As ISystemArguments Implements Interfaces.IDisplayGrid.SysArgs
+    Public Property SysArgs As ISystemArguments Implements IDisplayGrid.SysArgs
         Get
             Return mSysArgs
         End Get
@@ -392,7 +392,7 @@ Partial Public Class CustomPivotWithChartControl
     End Sub
 
 
-    Public Function GetFilterDescription() As String Implements Interfaces.IDisplayGrid.GetFilterDescription
+    Public Function GetFilterDescription() As String Implements IDisplayGrid.GetFilterDescription
         Dim sb As New System.Text.StringBuilder
         For Each f As PivotGridField In Me.PivotGrid.Fields
             Dim fv As PivotGridFieldFilterValues = f.FilterValues
@@ -419,13 +419,13 @@ Partial Public Class CustomPivotWithChartControl
         Return sb.ToString
     End Function
 
-    ReadOnly Property SupportsExportToImage As Boolean Implements Interfaces.IDisplayGrid.SupportsExportToImage
+    ReadOnly Property SupportsExportToImage As Boolean Implements IDisplayGrid.SupportsExportToImage
         Get
             Return True
         End Get
     End Property
 
-    Public Sub SetCustomMenuVisibility(visible As Boolean) Implements Interfaces.IDisplayGrid.SetCustomMenuVisibility
+    Public Sub SetCustomMenuVisibility(visible As Boolean) Implements IDisplayGrid.SetCustomMenuVisibility
         If Me.biPivotGridOptions Is Nothing Then Exit Sub
         If visible Then
             Me.biPivotGridOptions.Visibility = DevExpress.XtraBars.BarItemVisibility.Always
@@ -438,7 +438,7 @@ Partial Public Class CustomPivotWithChartControl
     ''' The saved string bundles the pivot layout, the chart options, the filter-area flag, the
     ''' display mode and the merge-rows flag. The merge-columns flag is not saved.
     ''' </summary>
-    Public Function GetLayoutString() As String Implements Interfaces.IDisplayGrid.GetLayoutString
+    Public Function GetLayoutString() As String Implements IDisplayGrid.GetLayoutString
         Dim layoutString As String = ""
 
         Dim layoutOptions As New LayoutOptions.PivotWithChartLayoutOptions
@@ -448,7 +448,7 @@ Partial Public Class CustomPivotWithChartControl
             ' The stream is rewound so it is read from the start rather than from where the save
             ' left off.
             mem.Position = 0
-            layoutString = Util.StreamToString(mem)
+            layoutString = Core.Util.StreamToString(mem)
             mem.Close()
         End Using
 
@@ -477,7 +477,7 @@ Partial Public Class CustomPivotWithChartControl
         End Try
     End Sub
 
-    Public Sub RestoreLayout(layoutString As String) Implements Interfaces.IDisplayGrid.RestoreLayout
+    Public Sub RestoreLayout(layoutString As String) Implements IDisplayGrid.RestoreLayout
 
         If String.IsNullOrEmpty(layoutString) Then Exit Sub
         ' This blocks re-entry while a restore is already running.
@@ -503,7 +503,7 @@ Partial Public Class CustomPivotWithChartControl
 
             Dim lay As LayoutOptions.PivotWithChartLayoutOptions = LayoutOptions.PivotWithChartLayoutOptions.Deserialize(layoutString)
 
-            Using mem As System.IO.MemoryStream = Util.StringToStream(lay.PivotGridLayoutString)
+            Using mem As System.IO.MemoryStream = Core.Util.StringToStream(lay.PivotGridLayoutString)
                 mem.Position = 0
                 Me.PivotGrid.RestoreLayoutFromStream(mem)
                 mem.Close()
@@ -608,7 +608,7 @@ Partial Public Class CustomPivotWithChartControl
 
     End Sub
 
-    Public Sub ClosingControl() Implements Interfaces.IDisplayGrid.ClosingControl
+    Public Sub ClosingControl() Implements IDisplayGrid.ClosingControl
         If Me.mGridSearchHelper Is Nothing = False Then
             Me.mGridSearchHelper.Detach()
             Me.mGridSearchHelper = Nothing
@@ -645,7 +645,7 @@ Partial Public Class CustomPivotWithChartControl
 
     <ComponentModel.Browsable(False)> _
     <ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)> _
-    Public ReadOnly Property GridControl() As System.Windows.Forms.Control Implements Interfaces.IDisplayGrid.GridControl
+    Public ReadOnly Property GridControl() As System.Windows.Forms.Control Implements IDisplayGrid.GridControl
         Get
             Return Me.PivotGrid
         End Get
@@ -653,7 +653,7 @@ Partial Public Class CustomPivotWithChartControl
 
     <ComponentModel.Browsable(False)> _
     <ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)> _
-    Public Property DataSource As Object Implements Interfaces.IDisplayGrid.DataSource
+    Public Property DataSource As Object Implements IDisplayGrid.DataSource
         Get
             Return Me.PivotGrid.DataSource
         End Get
@@ -676,7 +676,7 @@ Partial Public Class CustomPivotWithChartControl
     ''' <returns>Boolean indicating whether fields will be auto populated on datasource change.</returns>
     ''' <remarks>Does not support Drill Down</remarks>
     <ComponentModel.DefaultValue(True)> _
-    Public Property AutoPopulateFields As Boolean Implements Interfaces.IDisplayGrid.AutoPopulateFields
+    Public Property AutoPopulateFields As Boolean Implements IDisplayGrid.AutoPopulateFields
         Get
             Return mAutoPopulateFields
         End Get
@@ -882,7 +882,7 @@ Partial Public Class CustomPivotWithChartControl
     End Sub
 
 
-    Public Sub ShowFieldChooser() Implements Interfaces.IDisplayGrid.ShowFieldChooser
+    Public Sub ShowFieldChooser() Implements IDisplayGrid.ShowFieldChooser
         ' Each call toggles the panel, so calling it while the panel is visible hides it.
         If Me.SplitContainerControl2.PanelVisibility = DevExpress.XtraEditors.SplitPanelVisibility.Both Then
             Me.SplitContainerControl2.PanelVisibility = DevExpress.XtraEditors.SplitPanelVisibility.Panel1
@@ -919,7 +919,7 @@ Partial Public Class CustomPivotWithChartControl
         End Try
     End Function
 
-    Public Sub Init(host As Torvovia.WinUI.Interfaces.IHostGridViewControls) Implements Interfaces.IDisplayGrid.Init
+    Public Sub Init(host As IHostGridViewControls) Implements IDisplayGrid.Init
         ' The control fills the host's grid container. Its filter panel is moved into the host's
         ' separate filter container.
         Me.Parent = host.GridContainer
@@ -981,7 +981,7 @@ Partial Public Class CustomPivotWithChartControl
     End Sub
 
 
-    Public Property TitleName As String Implements Interfaces.IDisplayGrid.TitleName
+    Public Property TitleName As String Implements IDisplayGrid.TitleName
         Get
             Return mTitleName
         End Get
@@ -1262,7 +1262,7 @@ Partial Public Class CustomPivotWithChartControl
 
         Dim list = GridFormatHelper.GetFormatMenuItemTags(fieldName)
 
-        For Each tag In list
+        For Each tag As GridFormatHelper.GridFormatFieldTag In list
             AddColumnFormatMenu(miSub, tag)
         Next
     End Sub
@@ -1663,7 +1663,7 @@ Partial Public Class CustomPivotWithChartControl
 
     End Function
 
-    Public Sub ExportToFile() Implements Interfaces.IDisplayGrid.ExportToFile
+    Public Sub ExportToFile() Implements IDisplayGrid.ExportToFile
 
         Dim msg As String = String.Empty
         ' A False result with an empty message is not reported to the user.

@@ -1,6 +1,5 @@
 Imports Torvovia.Interfaces
 Imports Torvovia.Core
-Imports Torvovia.WinUI.Interfaces
 Imports DevExpress.XtraCharts
 Imports DevExpress.Utils
 
@@ -19,19 +18,19 @@ Namespace Controls
 
 #End Region
 
-    Public ReadOnly Property Chart As DevExpress.XtraCharts.ChartControl Implements Interfaces.IDisplayChart.Chart
+    Public ReadOnly Property Chart As DevExpress.XtraCharts.ChartControl Implements IDisplayChart.Chart
         Get
             Return ChartControl1
         End Get
     End Property
 
-    Public Sub ClosingControl() Implements Interfaces.IDisplayChart.ClosingControl
+    Public Sub ClosingControl() Implements IDisplayChart.ClosingControl
         ' The hover handler uses ToolTipController1 without a null check, so call this only once
         ' hot tracking has ended.
         Me.ToolTipController1 = Nothing
     End Sub
 
-    Public Sub ExportToFile() Implements Interfaces.IDisplayChart.ExportToFile
+    Public Sub ExportToFile() Implements IDisplayChart.ExportToFile
         Dim OutputFileName As String = String.Empty
         ' On a False result the text left in OutputFileName is what gets shown as the error; if it
         ' stays empty, the failure is not reported.
@@ -48,21 +47,30 @@ Namespace Controls
         End If
     End Sub
 
-    Public Sub Init(ByVal chartHost As Interfaces.IHostChartViewControls) Implements Interfaces.IDisplayChart.Init
+    Public Sub Init(ByVal chartHost As IHostChartViewControls) Implements IDisplayChart.Init
         ' Makes the chart fill the host's container.
         Me.Parent = chartHost.ChartContainerControl
         Me.Dock = DockStyle.Fill
     End Sub
 
-    Public ReadOnly Property CanCustomZoom As Boolean Implements Interfaces.IDisplayChart.CanCustomZoom
+    Public ReadOnly Property CanCustomZoom As Boolean Implements IDisplayChart.CanCustomZoom
         Get
             Return False
         End Get
     End Property
 
-    Public ReadOnly Property ChartTitle As String Implements Interfaces.IDisplayChart.ChartTitle
+    Public ReadOnly Property ChartTitle As String Implements IDisplayChart.ChartTitle
         Get
             Return ""
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' None: the chart is shown as it was built, so no view drop-down is offered.
+    ''' </summary>
+    Public ReadOnly Property SupportedViewTypes As ViewType() Implements IDisplayChart.SupportedViewTypes
+        Get
+            Return New ViewType() {}
         End Get
     End Property
 
@@ -102,7 +110,7 @@ Namespace Controls
 
 #Region " ISystemArguments "
 
-    Public Property SysArgs As ISystemArguments Implements Interfaces.IDisplayChart.SysArgs
+    Public Property SysArgs As ISystemArguments Implements IDisplayChart.SysArgs
         Get
             Return Me.mSysArgs
         End Get

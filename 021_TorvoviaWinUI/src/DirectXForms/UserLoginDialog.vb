@@ -53,6 +53,33 @@ Public Class UserLoginDialog
         HtmlContentControl1.DataContext = BindingSource1
     End Sub
 
+    ''' <summary>
+    ''' Takes the application to log on to and the start-up settings, and sets up the form from
+    ''' them; called before OpenForm.
+    ''' </summary>
+    Public Sub Init(MyApp As ISeltaRenApplication, startUpArgs As StartUpArguments) Implements IUserLoginDialog.Init
+        _app = MyApp
+        _startUpArgs = startUpArgs
+        mUserPreLoginSettings = If(startUpArgs.UserPreLoginSettings, New UserPreLoginSettings)
+        ShowTranslationSelectionOnLogOnForm = startUpArgs.ShowTranslationSelectionOnLogOnForm
+        InitApplicationDefaultStyles()
+        If ShowTranslationSelectionOnLogOnForm Then InitTranslationTypeSelect()
+        InitDataFields()
+    End Sub
+
+    ''' <summary>
+    ''' Fills the form from the settings kept from the last logon.
+    ''' </summary>
+    Private Sub DefaultsLoad()
+        With mUserPreLoginSettings
+            LogonName = .LogonName
+            If .SavePassword AndAlso Len(.LogonPassword) > 0 Then Password = Decrypt(.LogonPassword)
+            Options.RememberMe = .SavePassword
+            Options.ConnectAutomatically = .AutoConnect
+            UseWindowsUserNameToLogon = .UseWindowsUserNameToLogon
+        End With
+    End Sub
+
     Public Sub OpenForm() Implements IUserLoginDialog.OpenForm
         Ok = False
         DefaultsLoad()
@@ -314,7 +341,7 @@ Public Class UserLoginDialog
             End If
 
             Select Case _app.SysArgs.ClientType
-                Case ISystemArguments.ClientTypeIndex.Rad
+                Case ISystemArguments.ClientTypeIndex.Windows
                     If Not _app.Login(LogonName, Password, bUsingWindowsAuthentication) Then
                         LogonFailDisplay(_app.ReturnErrors(0).ToString)
                         Password = String.Empty
@@ -458,7 +485,7 @@ Public Class UserLoginDialog
         Try
             If Not LogonIsValid(False) Then
                 Select Case _ClientType
-                    Case ISystemArguments.ClientTypeIndex.Rad
+                    Case ISystemArguments.ClientTypeIndex.Windows
                         If _app.RestartRecommended Then
                             Ok = False
                             Close()

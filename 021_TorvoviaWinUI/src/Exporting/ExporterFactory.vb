@@ -701,7 +701,7 @@ Namespace Exporting
                             If exportOptions.PdfExportOptions Is Nothing Then
                                 Dim pdfOptions As New PdfExportOptions With {.ImageQuality = PdfJpegImageQuality.High}
                                 With pdfOptions
-                                    .DocumentOptions.Application = Application.ProductName
+                                    .DocumentOptions.Application = System.Windows.Forms.Application.ProductName
                                     .DocumentOptions.Author = Environment.UserName
                                     grid.MainView.ExportToPdf(fileName, pdfOptions)
                                 End With

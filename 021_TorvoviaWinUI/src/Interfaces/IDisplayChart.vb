@@ -7,7 +7,6 @@ Imports Torvovia.Interfaces
 Imports Torvovia.Core
 Imports Torvovia.Reporting
 
-Namespace Interfaces
 	''' <summary>
 	''' Chart views are given their host through Init. The host owns the containers, the bar manager
 	''' and the zoom editor that the view uses.
@@ -172,4 +171,3 @@ Namespace Interfaces
 		ReadOnly Property BarManager As BarManager
 		Property ShowTitle As Boolean
 	End Interface
-End Namespace

@@ -55,16 +55,16 @@ Public Class Generic
             ' No dedicated edit form type exists, so use the generic edit form
             If EditFormType Is Nothing Then
 
-                For i As Integer = 0 To Application.OpenForms.Count - 1
+                For i As Integer = 0 To System.Windows.Forms.Application.OpenForms.Count - 1
 
                     ' An open form counts as a match only by its Name. Any form named
                     ' "<class>Edit" is cast to GenericEditForm.
-                    Select Case Application.OpenForms(i).Name
+                    Select Case System.Windows.Forms.Application.OpenForms(i).Name
 
                         Case EditFormName
                             ' name has to match class name so that LAYOUT initialisation works
                             Dim fea As GenericEditForm =
-                                DirectCast(Application.OpenForms(i), GenericEditForm)
+                                DirectCast(System.Windows.Forms.Application.OpenForms(i), GenericEditForm)
 
                             ' Equals on boxed ids also compares their types. An Integer 5 does not
                             ' match a Long 5, so a new form would open for the same record.
@@ -74,7 +74,7 @@ Public Class Generic
                                 End If
                                 fea.Activate()
                                 fea.BringToFront()
-                                Return Application.OpenForms(i)
+                                Return System.Windows.Forms.Application.OpenForms(i)
                             Else
                                 ' form is open for different data object id
                                 fea = Nothing
@@ -243,7 +243,7 @@ Public Class Generic
                 ' The search defaults are set while IsLoading is True, and IsLoading is lowered
                 ' before OpenForm.
                 .IsLoading = True
-                For Each pv In propertyValues
+                For Each pv As PropertyValue In propertyValues
                     .SetControlValueByPropertyName(pv.PropertyName, pv.Value)
                 Next
                 .IsLoading = False

@@ -171,7 +171,7 @@ Public Class GenericCheckedListControl
         Me.UnCheckAll()
         Me._ParentValue = parentValue
         Dim args As IFilterArguments = Me.DataObject.CreateInstanceOfFilterArguments
-        args.SetProperty(Me._ParentPropertyName, parentValue, "=")
+        args.SetProperty(Me._ParentPropertyName, parentValue, New Object() {"="})
         Dim dtb As DataTable = Me.DataObject.GetCheckedListData(args)
         For Each datrow As DataRow In dtb.Rows
             ' Column 2 of the returned data is taken as the child value to tick.
@@ -198,7 +198,7 @@ Public Class GenericCheckedListControl
         ' property is overwritten each time, so each count checks exactly one parent and child
         ' pair.
         Dim filterargs As Interfaces.IFilterArguments = Me.DataObject.CreateInstanceOfFilterArguments
-        filterargs.SetProperty(Me._ParentPropertyName, parentId, "=")
+        filterargs.SetProperty(Me._ParentPropertyName, parentId, New Object() {"="})
         Dim m2mdata As Interfaces.WelteLix.IRGDataObject = Me.DataObject
         Dim val As Integer
         ' A link is added only when none exists for the pair, so saving twice does not create
@@ -206,7 +206,7 @@ Public Class GenericCheckedListControl
         For i = 0 To CheckedValues.Length - 1
             ' Item values must convert to Integer, or CInt throws.
             val = CInt(CheckedValues(i))
-            filterargs.SetProperty(Me._ChildPropertyName, val, "=")
+            filterargs.SetProperty(Me._ChildPropertyName, val, New Object() {"="})
             Dim reccount As Integer = m2mdata.RecordCountByFilterArguments(filterargs)
             If reccount = 0 Then
                 m2mdata.AddNew()
@@ -227,7 +227,7 @@ Public Class GenericCheckedListControl
         ' link.
         For i = 0 To unCheckedValues.Length - 1
             val = CInt(unCheckedValues(i))
-            filterargs.SetProperty(Me._ChildPropertyName, val, "=")
+            filterargs.SetProperty(Me._ChildPropertyName, val, New Object() {"="})
             Dim reccount As Integer = m2mdata.RecordCountByFilterArguments(filterargs)
             If reccount > 0 Then
                 Dim res As Interfaces.IMethodResult = m2mdata.DeleteRecordsByFilterArguments(filterargs, False, True)

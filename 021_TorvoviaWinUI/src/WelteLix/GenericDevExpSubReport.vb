@@ -75,10 +75,10 @@ Public Class GenericDevExpSubReport
 
             ' Any unit other than hundredths of an inch is treated as tenths of a millimetre.
             If Me.ReportUnit = DevExpress.XtraReports.UI.ReportUnit.HundredthsOfAnInch Then
-                Gr.PageUnit = Drawing.GraphicsUnit.Inch
+                Gr.PageUnit = System.Drawing.GraphicsUnit.Inch
                 factor = 100
             Else
-                Gr.PageUnit = Drawing.GraphicsUnit.Millimeter
+                Gr.PageUnit = System.Drawing.GraphicsUnit.Millimeter
                 factor = 10
             End If
 

@@ -24,18 +24,18 @@ Public Class GenericEditControl : Inherits GenericBaseUserControl : Implements I
     ''' Must run before OpenRecord, AddDefaultPropertyValue or any validation, because GricSurface
     ''' is created here.
     ''' </summary>
-    Public Sub Init(ByVal businessObject As IRGDataObject) Implements IGenericUI.Init
+    Public Sub Init(ByVal businessObject As IRGDataObject)
         If businessObject Is Nothing Then Throw New ArgumentNullException("businessObject")
         If businessObject.SysArgs Is Nothing Then Throw New NullReferenceException("SysArgs property of business object is not set")
         Me.DataObject = businessObject
         GricSurface = New GenericSurface
         GricSurface.Init(Me.PnlGeneric, businessObject, 0, Me.ParentForm)
     End Sub
-    <Browsable(False)> Public Property DataObject As IRGDataObject Implements IGenericUI.DataObject
+    <Browsable(False)> Public Property DataObject As IRGDataObject
     ' Fired when "Id" property is manually (programatically) set.
     Public Event IdChanged(ByVal value As Object)
     Private mnId As Object
-    Public Overridable Property Id As Object Implements IGenericUI.Id
+    Public Overridable Property Id As Object
         Get
             Return mnId
         End Get
@@ -60,7 +60,7 @@ Public Class GenericEditControl : Inherits GenericBaseUserControl : Implements I
         End Set
     End Property
     <DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden), Browsable(False)> _
-    Public Overloads Property Title As String Implements IGenericUI.Title
+    Public Overloads Property Title As String
         Get
             Return GrpTitle.Text
         End Get
@@ -68,19 +68,19 @@ Public Class GenericEditControl : Inherits GenericBaseUserControl : Implements I
             GrpTitle.Text = value
         End Set
     End Property
-    Public Property IsNew As Boolean Implements IGenericUI.IsNew
+    Public Property IsNew As Boolean
     ''' <summary>
     ''' Nothing or an Integer 0 starts a new record. Any other value, including a non-Integer zero,
     ''' is passed to DataObject.OpenRecord as an existing key.
     ''' </summary>
-    Public Function OpenRecord(ByVal value As Object) As Boolean Implements IGenericUI.OpenRecord
+    Public Function OpenRecord(ByVal value As Object) As Boolean
         Dim bNew As Boolean
         Dim sMsg As String
         If value Is Nothing Then
             bNew = True
         Else
             If TypeOf value Is Integer Then
-                bNew = (ObjToInt32(value) = 0)
+                bNew = (Core.Data.ObjToInt32(value) = 0)
             End If
         End If
         If bNew Then
@@ -134,13 +134,13 @@ Public Class GenericEditControl : Inherits GenericBaseUserControl : Implements I
     ''' Throws ArgumentException when the property has no editor on the surface. The value takes
     ''' effect as the editor's InitialValue.
     ''' </summary>
-    Public Sub AddDefaultPropertyValue(ByVal propertyName As String, ByVal value As Object) Implements IGenericUI.AddDefaultPropertyValue
+    Public Sub AddDefaultPropertyValue(ByVal propertyName As String, ByVal value As Object)
         ' Discover if propertyName is a control property, if so, set the default value so that when a record is being created it populates this correctly.
         Dim cp As ControlProperties = GricSurface.GetControlProperty(propertyName)
         If cp Is Nothing Then Throw New ArgumentException(String.Format("Unable to find control property item for property name = [{0}].", propertyName))
         cp.InitialValue = value
     End Sub
-    Public Sub AfterDefaultPropertyValuesSet() Implements IGenericUI.AfterDefaultPropertyValuesSet
+    Public Sub AfterDefaultPropertyValuesSet()
         DataObject.AfterDefaultPropertyValuesSet(Me)
     End Sub
     Private Sub AddNew()
@@ -216,7 +216,7 @@ Public Class GenericEditControl : Inherits GenericBaseUserControl : Implements I
     ''' Side effect: the data object is loaded with the current editor values before validation.
     ''' Errors at this level carry an empty property name.
     ''' </summary>
-    Public Function ValidateRecord() As List(Of IValidateRecordResult) Implements IGenericUI.ValidateRecord
+    Public Function ValidateRecord() As List(Of IValidateRecordResult)
         Dim results As New List(Of IValidateRecordResult)
         Dim nothings As String = String.Empty
         If DataObject Is Nothing Then
@@ -237,7 +237,7 @@ Public Class GenericEditControl : Inherits GenericBaseUserControl : Implements I
     ''' The record is re-created or re-read by Id first, so the editor values are written onto the
     ''' current stored state before saving.
     ''' </summary>
-    Public Overridable Function RecordSave() As Boolean Implements IGenericUI.RecordSave
+    Public Overridable Function RecordSave() As Boolean
         Dim sMsg As String = String.Empty
         Try
             ' The Finally block resets IsSaving on every exit path, including the early Return
@@ -283,7 +283,7 @@ Public Class GenericEditControl : Inherits GenericBaseUserControl : Implements I
         DirtyReset()
         Return True
     End Function
-    Public Sub RefreshDependantControlDataSources() Implements IGenericUI.RefreshDependantControlDataSources
+    Public Sub RefreshDependantControlDataSources()
         If GricSurface Is Nothing Then
             Throw New ApplicationException("Generic Surface Not set.")
         End If
@@ -310,7 +310,7 @@ Public Class GenericEditControl : Inherits GenericBaseUserControl : Implements I
             ShowErr(ex)
         End Try
     End Sub
-    Public Overridable Sub ErrorsClear() Implements IGenericUI.ErrorsClear
+    Public Overridable Sub ErrorsClear()
         ErrProvider1.Clear()
         ' Lookup controls keep their own error display, so ErrProvider1.Clear alone would leave
         ' their errors visible.
@@ -397,7 +397,7 @@ Public Class GenericEditControl : Inherits GenericBaseUserControl : Implements I
         Next
     End Sub
 
-    Public Function GetControlByPropertyName(ByVal propertyName As String) As Control Implements IGenericUI.GetControlByPropertyName
+    Public Function GetControlByPropertyName(ByVal propertyName As String) As Control
         Return Me.GricSurface.GetControlByPropertyName(propertyName)
     End Function
 

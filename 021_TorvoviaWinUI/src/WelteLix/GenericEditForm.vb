@@ -328,7 +328,7 @@ Public Class GenericEditForm : Inherits BaseForms.BaseForm
         ' Pending messages are processed before DirtyReset. Change notifications raised while the
         ' values were loading are therefore handled first and then cleared, and do not leave the
         ' form dirty.
-        Application.DoEvents()
+        System.Windows.Forms.Application.DoEvents()
 
         DirtyReset()
 

@@ -515,7 +515,7 @@ Public Class GenericListControl
     ''' </summary>
     Private Sub DataObjectInit(ByVal datObject As IRGDataObject)
         _DataObject = datObject
-        _DeletedDateColumnName = ToWords(datObject.DeletedDateFieldName)
+        _DeletedDateColumnName = Generic.ToWords(datObject.DeletedDateFieldName)
         _UsesDeletedDate = _DeletedDateColumnName.Length > 0
         If _UsesDeletedDate Then
             With Me.BslGridView.Appearance.Row
@@ -1788,7 +1788,7 @@ Public Class GenericListControl
         ' Without a dedicated form type, an open GenericEditForm with the same name and id is
         ' brought back instead of opening a second copy.
         If type Is Nothing Then
-            Dim openForms As FormCollection = Application.OpenForms
+            Dim openForms As FormCollection = System.Windows.Forms.Application.OpenForms
             For i = 0 To openForms.Count - 1
                 If openForms(i).Name = formName Then
                     Dim editForm = CType(openForms(i), GenericEditForm)
@@ -1807,7 +1807,7 @@ Public Class GenericListControl
             With CType(frm, GenericEditForm)
                 .Name = String.Format("{0}Edit", datObject.GetType.Name)
                 .InitDataObject(datObject, Me.ParentForm)
-                .OpenForm(value, Me.ParentForm, SearchFormModeIndex.Normal)
+                .OpenForm(value, Me.ParentForm)
 
                 ' Filter values become defaults only for a new record. The filters are applied,
                 ' dependent lists are refreshed, then the filters are applied again, so cascaded
@@ -1834,7 +1834,7 @@ Public Class GenericListControl
             .DefaultPropertyValues = Me.GricSurface.GetPropertyControlsWithoutIgnoreValues()
 
             ' If an existing record is being fetched don't apply filters
-            .OpenForm(value, Me.ParentForm, SearchFormModeIndex.Normal)
+            .OpenForm(value, Me.ParentForm)
 
             ' Here only Nothing counts as a new record; an id of 0 goes through as an existing
             ' one.

@@ -203,7 +203,7 @@ Public Class GenericLookUpEdit
                     ' The ID is requested before the form opens so that the reply sent back when
                     ' the new record is saved can be matched in GenericLookUpEdit_SendMessage.
                     MessageId = objObjectEvents.RequestMessageID
-                    For Each pv In DefaultPropertyValues
+                    For Each pv As PropertyValue In DefaultPropertyValues
                         MyForm.AddDefaultPropertyValue(pv.PropertyName, pv.Value)
                     Next
                     ' Record key 0 opens the form for a new record.

@@ -586,7 +586,7 @@ Namespace WelteLix
                 If v IsNot Nothing AndAlso Not v.Equals(prop.IgnoreValue) Then
                     Try
                         ' Properties that the lookup's filter arguments do not have are skipped.
-                        args.SetProperty(prop.PropertyName, v, "=")
+                        args.SetProperty(prop.PropertyName, v, New Object() {"="})
                     Catch
                     End Try
                 End If
@@ -595,7 +595,7 @@ Namespace WelteLix
             Try
                 ' The find text is set last, so it overrides any control value already set under
                 ' the FindMember name.
-                args.SetProperty(lkup.FindMember, lkup.TxFind.Text, "=")
+                args.SetProperty(lkup.FindMember, lkup.TxFind.Text, New Object() {"="})
             Catch
             End Try
 

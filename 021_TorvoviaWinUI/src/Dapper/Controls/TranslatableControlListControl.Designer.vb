@@ -295,7 +295,7 @@ Partial Class TranslatableControlListControl
         Me.Appearance.BackColor = System.Drawing.SystemColors.Control
         Me.Appearance.Options.UseBackColor = True
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.GridLayoutPreserve = Torvovia.WinUI.Dapper.Controls.GridLayoutPeserveOption.Off
+        Me.GridLayoutPreserve = Torvovia.WinUI.GridLayoutPeserveOption.Off
         Me.HideDeleted = False
         Me.Mode = Torvovia.WinUI.Application.ListFormMode.Normal
         Me.Name = "TranslatableControlListControl"

@@ -13,7 +13,7 @@ Public Class TranslatableControlListControl
 
 #Region " Public Properties And Methods"
 
-    Public Sub Init(ByVal businessObject As BO.TranslatableControl)
+    Public Overloads Sub Init(ByVal businessObject As BO.TranslatableControl)
 
         ' A business object with SysArgs set is required, because InitCommon reads CoreApp from
         ' it.
@@ -165,7 +165,7 @@ Public Class TranslatableControlListControl
 
                 oEdit.OpenForm(intId, iDefaultValues)
 
-                If oEdit.UiHasErrors Then
+                If Not oEdit.UiHasErrors.IsSuccessful Then
                     'do nothing
                 End If
 

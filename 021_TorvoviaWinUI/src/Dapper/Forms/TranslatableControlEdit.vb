@@ -228,7 +228,7 @@ Public Class TranslatableControlEdit
             rtn = bo.SaveRecord()
 
             Select Case rtn.Result
-                Case IMethodResult.MethodResultStatus.Locked
+                Case IMethodResult.MethodResultStatus.ValidationFailed
                     mSysArgs.ShowErr(Me, rtn)
                     Return False
                 ' The Review result shows its message and offers to open the record again in a

@@ -3,6 +3,7 @@ Imports System.DirectoryServices
 Imports Torvovia.Core
 Imports Torvovia.WinUI.BaseForms
 Imports Torvovia.Core.DapperBusinessObjects
+Imports TranslatableControl = Torvovia.Core.DapperBusinessObjects.TranslatableControl
 Imports Torvovia.WinUI.Dapper.Controls
 Imports Torvovia.Interfaces
 Imports DevExpress.Utils

@@ -69,7 +69,7 @@ Partial Class GenericListControl
     Private Sub DataObjectInit(datObject As IRGDataObject)
         _DataObject = datObject
         ' An empty deleted-date name turns off deleted-record support and hides the checkbox.
-        _DeletedDateColumnName = ToWords(datObject.DeletedDateFieldName)
+        _DeletedDateColumnName = Generic.ToWords(datObject.DeletedDateFieldName)
         _UsesDeletedDate = _DeletedDateColumnName.Length > 0
 
         'setup the row appearance changes for IsDeleted

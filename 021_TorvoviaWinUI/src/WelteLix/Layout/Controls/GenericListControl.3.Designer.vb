@@ -13,7 +13,7 @@ Imports Torvovia.WinUI.WelteLix.Layout
 
 Namespace WelteLix.Layout.Controls
 Partial Class GenericListControl
-    Inherits Controls.GenericBaseUserControl
+    Inherits GenericBaseUserControl
 
     Protected WithEvents BslGridControl As DevExpress.XtraGrid.GridControl
     Protected WithEvents BslGridView As DevExpress.XtraGrid.Views.Grid.GridView

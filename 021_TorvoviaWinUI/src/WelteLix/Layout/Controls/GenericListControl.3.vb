@@ -10,7 +10,7 @@ Imports Torvovia.Interfaces.WelteLix
 Imports Torvovia.WinUI.Helpers
 
 Namespace WelteLix.Layout.Controls
-    Partial Public Class GenericListControl : Inherits Torvovia.WinUI.WelteLix.Layout.Controls.GenericBaseUserControl
+    Partial Public Class GenericListControl : Inherits GenericBaseUserControl
         Implements IGenericListControl
 
 #Region "Variable Declarations"
@@ -98,7 +98,7 @@ Namespace WelteLix.Layout.Controls
             Me.ExportToolStripMenuItem.Enabled = gridHasRows
         End Sub
 
-        <System.ComponentModel.DefaultValue(IGenericListControl.ListFormModeIndex.None)>
+        <System.ComponentModel.DefaultValue(IGenericListControl.ListFormModeIndex.Normal)>
         Public Property Mode() As IGenericListControl.ListFormModeIndex Implements IGenericListControl.Mode
             Get
                 Return Me.mMode

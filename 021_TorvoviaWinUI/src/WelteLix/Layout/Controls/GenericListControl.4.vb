@@ -113,7 +113,7 @@ Partial Public Class GenericListControl
         ' name and the same Id is brought forward instead of opening a second one.
         If editFormType Is Nothing Then
 
-            Dim openForms As FormCollection = Application.OpenForms
+            Dim openForms As FormCollection = System.Windows.Forms.Application.OpenForms
             For formIndex As Integer = 0 To openForms.Count - 1
                 If openForms(formIndex).Name = editFormName Then
 

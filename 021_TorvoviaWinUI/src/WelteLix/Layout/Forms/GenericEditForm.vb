@@ -215,7 +215,7 @@ Public Class GenericEditForm
         ' Lookup controls show their own error. Other WinForms controls use ErrProvider1. Anything
         ' that is not a Control gets no error display.
         If TypeOf ctrl Is rsLookupControl Then
-            With CType(ctrl, Torvovia.WinUI.rsCombo.rsLookupControl)
+            With CType(ctrl, Torvovia.WinUI.rsLookupControl)
                 If errMsg.Length = 0 Then
                     .ClearError()
                 Else
@@ -437,7 +437,7 @@ Public Class GenericEditForm
                 Return False
             End If
 
-            Me.GricSurface.LoadControlValues(Me.DataObject.GetUISchema)
+            Me.GricSurface.LoadControlValues(Me.DataObject.GetUISchema(Torvovia.Interfaces.WelteLix.IRGDataObject.PropertyGroupIndex.Edit))
             ' The title shows the object type in words followed by the record's description.
             Me.Text = String.Format("{0}: {1}", Me.DataObject.ClassNameAsWords, .UniqueDescription)
             Me.Id = Value
@@ -885,7 +885,7 @@ Public Class GenericEditForm
         Me.DataObject.AddNew()
 
         Me.Id = Me.DataObject.Id
-        Me.GricSurface.LoadControlValues(DataObject.GetUISchema)
+        Me.GricSurface.LoadControlValues(DataObject.GetUISchema(Torvovia.Interfaces.WelteLix.IRGDataObject.PropertyGroupIndex.Edit))
 
         If DefaultPropertyValues.Count > 0 Then
             Me.GenericListControlFilterPropertiesApply()

@@ -16,7 +16,7 @@ Namespace WelteLix.Layout.Forms
 
 #Region "Control and member variable declarations"
 
-        Public WithEvents BaseListControl As GenericListControl
+        Public WithEvents BaseListControl As Controls.GenericListControl
         Private _classAsWords As String
         Private SettingsPrefix As String = String.Empty ' Prefixed to form class name when windows is saving size information
         Public SaveUserSettings As Boolean
@@ -39,7 +39,7 @@ Namespace WelteLix.Layout.Forms
         '    * The OK button is shown and returns the selection to the caller
         '    * The cancel button is labelled cancel and works normally
         ' =================================================================================
-        Public Sub New(ByVal blc As GenericListControl)
+        Public Sub New(ByVal blc As Controls.GenericListControl)
 
             ' This call is required by the Windows Form Designer.
             InitializeComponent()
@@ -112,7 +112,7 @@ Namespace WelteLix.Layout.Forms
 #Region "Properties"
 
         ' Expose the generic list control
-        Public ReadOnly Property GenericListControl As GenericListControl
+        Public ReadOnly Property GenericListControl As Controls.GenericListControl
             Get
                 Return BaseListControl
             End Get

@@ -1,0 +1,178 @@
+Imports System.Data.Common
+Imports Torvovia.Core
+Imports Torvovia.Interfaces
+
+''' <summary>
+''' An operational cost of a sundry cost type charged to a packrun.
+''' </summary>
+Public Class PackrunOperationalCost
+    Inherits TableBusinessClass
+
+    Public Const DISPLAY_FIELDNAME As String = "PackrunId"
+    Public Const ClassNameToText As String = "Packrun Operational Cost"
+    Public Const TABLE_NAME As String = "[dbo].[PackrunOperationalCost]"
+
+#Region " Class Contructors "
+
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    Public Sub New(ByVal sysArgs As ISystemArguments)
+        MyBase.New(sysArgs)
+    End Sub
+
+    Public Sub New(ByVal transaction As DbTransaction)
+        MyBase.New(transaction)
+    End Sub
+
+    Public Sub New(ByVal sysArgs As ISystemArguments, ByVal transaction As DbTransaction)
+        MyBase.New(sysArgs, transaction)
+    End Sub
+
+    Protected Overrides Sub NewCommon(ByVal sysArgs As ISystemArguments, ByVal transaction As DbTransaction)
+        MyBase.NewCommon(sysArgs, transaction)
+        ClassNameAsWords = ClassNameToText
+    End Sub
+
+#End Region
+
+#Region " Properties "
+
+    Public Overrides ReadOnly Property TableName As String
+        Get
+            Return TABLE_NAME
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property DisplayMember As String
+        Get
+            Return DISPLAY_FIELDNAME
+        End Get
+    End Property
+
+    Public Property PackrunId As Integer
+        Get
+            Return CType(mDataRow("PackrunId"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            mDataRow("PackrunId") = value
+        End Set
+    End Property
+
+    Public Property SundryCostTypeId As Integer
+        Get
+            Return CType(mDataRow("SundryCostTypeId"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            mDataRow("SundryCostTypeId") = value
+        End Set
+    End Property
+
+    Public Property Quantity As Decimal
+        Get
+            Return CType(mDataRow("Quantity"), Decimal)
+        End Get
+        Set(ByVal value As Decimal)
+            mDataRow("Quantity") = value
+        End Set
+    End Property
+
+    Public Property Rate As Decimal
+        Get
+            Return CType(mDataRow("Rate"), Decimal)
+        End Get
+        Set(ByVal value As Decimal)
+            mDataRow("Rate") = value
+        End Set
+    End Property
+
+    Public Property GstApplicable As Boolean
+        Get
+            Return CType(mDataRow("GstApplicable"), Boolean)
+        End Get
+        Set(ByVal value As Boolean)
+            mDataRow("GstApplicable") = value
+        End Set
+    End Property
+
+    Public Property Exported As Boolean
+        Get
+            Return CType(mDataRow("Exported"), Boolean)
+        End Get
+        Set(ByVal value As Boolean)
+            mDataRow("Exported") = value
+        End Set
+    End Property
+
+#End Region
+
+#Region " Methods "
+
+    Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
+        Return New FilterArguments()
+    End Function
+
+    Public Function ListAsPackrunOperationalCostsBySundryCostTypeId(ByVal value As Integer, ByVal deletedDate As DateTime) As List(Of PackrunOperationalCost)
+        Return ListAs(Of PackrunOperationalCost)(ParentFilterArguments("SundryCostTypeId", value, deletedDate))
+    End Function
+
+    Public Function RecordCountBySundryCostTypeId(ByVal value As Integer, ByVal deletedDate As DateTime) As Integer
+        Return RecordCount(ParentFilterArguments("SundryCostTypeId", value, deletedDate))
+    End Function
+
+    Protected Overrides Sub mDataTableInit()
+        mDataTable = New DataTable
+        With mDataTable
+            .Columns.Add(New DataColumn("PackrunOperationalCostId", GetType(Integer)) With {.DefaultValue = 0})
+            .Columns.Add(New DataColumn("PackrunId", GetType(Integer)) With {.DefaultValue = -1})
+            .Columns.Add(New DataColumn("SundryCostTypeId", GetType(Integer)) With {.DefaultValue = -1})
+            .Columns.Add(New DataColumn("Quantity", GetType(Decimal)) With {.DefaultValue = 0D})
+            .Columns.Add(New DataColumn("Rate", GetType(Decimal)) With {.DefaultValue = 0D})
+            .Columns.Add(New DataColumn("GstApplicable", GetType(Boolean)) With {.DefaultValue = False})
+            .Columns.Add(New DataColumn("Exported", GetType(Boolean)) With {.DefaultValue = False})
+            .Columns.Add(New DataColumn("DeletedDate", GetType(DateTime)) With {.DefaultValue = Torvovia.Interfaces.Constants.EmptyDateValue})
+            .Columns.Add(New DataColumn("CreatedDateTime", GetType(DateTime)))
+            .Columns.Add(New DataColumn("ConcurTimeStamp", GetType(Byte())))
+        End With
+    End Sub
+
+#End Region
+
+#Region " Inner Classes "
+
+    Public Class FilterArguments
+        Inherits BaseFilterArguments
+
+        Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Integer
+            Get
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "PackrunId", 0)
+            End Get
+            Set(ByVal value As Integer)
+                SetFilter(TABLE_NAME, "PackrunId", DbType.Int32, value, arithOperator)
+            End Set
+        End Property
+
+        Public Property SundryCostTypeId(Optional ByVal arithOperator As String = "=") As Integer
+            Get
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "SundryCostTypeId", 0)
+            End Get
+            Set(ByVal value As Integer)
+                SetFilter(TABLE_NAME, "SundryCostTypeId", DbType.Int32, value, arithOperator)
+            End Set
+        End Property
+
+        Public Property Rate(Optional ByVal arithOperator As String = "=") As Decimal
+            Get
+                Return GetFilterValue(Of Decimal)(TABLE_NAME, "Rate", 0D)
+            End Get
+            Set(ByVal value As Decimal)
+                SetFilter(TABLE_NAME, "Rate", DbType.Decimal, value, arithOperator)
+            End Set
+        End Property
+
+    End Class
+
+#End Region
+
+End Class

@@ -1,0 +1,107 @@
+Imports System.Data.Common
+Imports Torvovia.Core
+Imports Torvovia.Interfaces
+
+''' <summary>
+''' A brand that a supplier packs under.
+''' </summary>
+Public Class SupplierSpecificBrand
+    Inherits TableBusinessClass
+
+    Public Const DISPLAY_FIELDNAME As String = "BrandId"
+    Public Const ClassNameToText As String = "Supplier Specific Brand"
+    Public Const TABLE_NAME As String = "[dbo].[SupplierSpecificBrand]"
+
+#Region " Class Contructors "
+
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    Public Sub New(ByVal sysArgs As ISystemArguments)
+        MyBase.New(sysArgs)
+    End Sub
+
+    Public Sub New(ByVal transaction As DbTransaction)
+        MyBase.New(transaction)
+    End Sub
+
+    Public Sub New(ByVal sysArgs As ISystemArguments, ByVal transaction As DbTransaction)
+        MyBase.New(sysArgs, transaction)
+    End Sub
+
+    Protected Overrides Sub NewCommon(ByVal sysArgs As ISystemArguments, ByVal transaction As DbTransaction)
+        MyBase.NewCommon(sysArgs, transaction)
+        ClassNameAsWords = ClassNameToText
+    End Sub
+
+#End Region
+
+#Region " Properties "
+
+    Public Overrides ReadOnly Property TableName As String
+        Get
+            Return TABLE_NAME
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property DisplayMember As String
+        Get
+            Return DISPLAY_FIELDNAME
+        End Get
+    End Property
+
+    Public Property SupplierId As Integer
+        Get
+            Return CType(mDataRow("SupplierId"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            mDataRow("SupplierId") = value
+        End Set
+    End Property
+
+    Public Property BrandId As Integer
+        Get
+            Return CType(mDataRow("BrandId"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            mDataRow("BrandId") = value
+        End Set
+    End Property
+
+#End Region
+
+#Region " Methods "
+
+    Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
+        Return New FilterArguments()
+    End Function
+
+    Public Function RecordCountBySupplierId(ByVal value As Integer, ByVal deletedDate As DateTime) As Integer
+        Return RecordCount(ParentFilterArguments("SupplierId", value, deletedDate))
+    End Function
+
+    Protected Overrides Sub mDataTableInit()
+        mDataTable = New DataTable
+        With mDataTable
+            .Columns.Add(New DataColumn("SupplierSpecificBrandId", GetType(Integer)) With {.DefaultValue = 0})
+            .Columns.Add(New DataColumn("SupplierId", GetType(Integer)) With {.DefaultValue = -1})
+            .Columns.Add(New DataColumn("BrandId", GetType(Integer)) With {.DefaultValue = -1})
+            .Columns.Add(New DataColumn("DeletedDate", GetType(DateTime)) With {.DefaultValue = Torvovia.Interfaces.Constants.EmptyDateValue})
+            .Columns.Add(New DataColumn("CreatedDateTime", GetType(DateTime)))
+            .Columns.Add(New DataColumn("ConcurTimeStamp", GetType(Byte())))
+        End With
+    End Sub
+
+#End Region
+
+#Region " Inner Classes "
+
+    Public Class FilterArguments
+        Inherits BaseFilterArguments
+
+    End Class
+
+#End Region
+
+End Class

@@ -1,0 +1,1 @@
+<%@ WebService Language="VB" CodeBehind="PrintingService.asmx.vb" Class="DorleZaDataService.PrintingService" %>

@@ -431,7 +431,7 @@ Public Class AccountingBranch
     End Sub
 
     Public Function GetIdByCode(value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 
     Public Overrides Function GetFieldNames() As String()
@@ -1505,6 +1505,15 @@ Public Class AccountingBranch
     End Function
 
 #End Region
+
+    Private Property FileImportValidator_ID As Object Implements Interfaces.IFileImportObjectValidator.ID
+        Get
+            Return ID
+        End Get
+        Set(value As Object)
+            ID = value
+        End Set
+    End Property
 
     Public Function ValidateRecordForImport(ByRef code As String, parentCode As String, requiredField As Boolean) As IMethodResult Implements Interfaces.IFileImportObjectValidator.ValidateRecordForImport
         Try

@@ -632,7 +632,7 @@ Public Class ChargeMethod
             Case ISystemArguments.ClientTypeIndex.WindowsClient, ISystemArguments.ClientTypeIndex.WindowsServerClient
                 Dim res As New MethodResult
 
-                If mSysArgs.DalvaVanProvider.SaveRecordData(CType(Me, DataObject), res.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveRecordData(CType(Me, IDataObject), res.ErrorMessage) Then
                     If broadCastEvents Then Broadcast(zalbeRexAction, Me.ID)
                     res.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -698,7 +698,7 @@ Public Class ChargeMethod
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WindowsClient, ISystemArguments.ClientTypeIndex.WindowsServerClient
                 Dim res As New MethodResult
-                If mSysArgs.DalvaVanProvider.SaveCheckedListData(CType(Me, DataObject), parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, res.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.SaveCheckedListData(CType(Me, IDataObject), parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, res.ErrorMessage) Then
                     res.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     res.Result = IMethodResult.MethodResultStatus.ServerError
@@ -928,7 +928,7 @@ Public Class ChargeMethod
                     ' EnforceDelete and ignoreWarnings go to the provider, which decides
                     ' itself. DeleteRecordOK and DeleteChildren below are not run for these
                     ' clients.
-                    If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, DataObject), value, ignoreWarnings, EnforceDelete, res.ErrorMessage) Then
+                    If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, res.ErrorMessage) Then
                         If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.objectDeleted, Me.ID)
                         res.Result = IMethodResult.MethodResultStatus.Success
                     Else
@@ -1012,7 +1012,7 @@ Public Class ChargeMethod
 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WindowsClient, ISystemArguments.ClientTypeIndex.WindowsServerClient
-                If mSysArgs.DalvaVanProvider.DeleteRecordOK(CType(Me, DataObject), value, oResult.ErrorMessage, oResult.WarningMessage, ignoreWarnings) Then
+                If mSysArgs.DalvaVanProvider.DeleteRecordOK(CType(Me, IDataObject), value, oResult.ErrorMessage, oResult.WarningMessage, ignoreWarnings) Then
                     oResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     oResult.Result = IMethodResult.MethodResultStatus.Warning
@@ -1202,7 +1202,7 @@ Public Class ChargeMethod
 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WindowsClient, ISystemArguments.ClientTypeIndex.WindowsServerClient
-                Return mSysArgs.DalvaVanProvider.ListAsDataTable(CType(Me, DataObject), filterArgs)
+                Return mSysArgs.DalvaVanProvider.ListAsDataTable(CType(Me, IDataObject), filterArgs)
 
             Case Else
                 ' Only an empty OptionalStringArgument is supported. Any other value throws
@@ -1291,7 +1291,7 @@ Public Class ChargeMethod
     Public Overrides Function FetchDataSet(fetchName As String, filterArgs As IFilterArguments) As DataSet
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WindowsClient, ISystemArguments.ClientTypeIndex.WindowsServerClient
-                Return mSysArgs.DalvaVanProvider.FetchDataSet(CType(Me, DataObject), fetchName, filterArgs)
+                Return mSysArgs.DalvaVanProvider.FetchDataSet(CType(Me, IDataObject), fetchName, filterArgs)
             Case Else
                 ' On non-Windows clients no fetch name is supported, so every call here throws
                 ' NotImplementedException.
@@ -1305,7 +1305,7 @@ Public Class ChargeMethod
     Public Overrides Function PerformGenericOperation(methodName As String, szData As String, ByRef errmsg As String) As Boolean
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WindowsClient, ISystemArguments.ClientTypeIndex.WindowsServerClient
-                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, DataObject), methodName, szData, errmsg)
+                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, IDataObject), methodName, szData, errmsg)
             Case Else
                 ' On non-Windows clients every method name returns False with errmsg set.
                 Select Case methodName
@@ -1319,7 +1319,7 @@ Public Class ChargeMethod
     Public Overrides Function PerformGenericOperation(fetchName As String, dsData As DataSet, ByRef errMsg As String) As Boolean
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WindowsClient, ISystemArguments.ClientTypeIndex.WindowsServerClient
-                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, DataObject), fetchName, dsData, errMsg)
+                Return mSysArgs.DalvaVanProvider.PerformGenericOperation(CType(Me, IDataObject), fetchName, dsData, errMsg)
             Case Else
                 Select Case fetchName
                     Case Else

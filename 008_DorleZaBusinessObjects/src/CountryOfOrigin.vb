@@ -1255,7 +1255,7 @@ Public Class CountryOfOrigin : Inherits BaseBusinessClass
         End Set
     End Property
 
-    Public Overrides Property ID As Object
+    Public Overrides Property ID As Object Implements IFileImportObjectValidator.ID
         Get
             ' A DBNull key reads as 0, so unsaved rows compare equal to the "not specified"
             ' value used by OpenRecord and DeleteRecord.

@@ -1836,7 +1836,7 @@ Partial Public Class CreditNote
 	''' cost type. Column names are compared in lower case and other columns are ignored.
 	''' Non-numeric values make CDec or CInt throw.
 	''' </summary>
-	Public Function CostLinesExist(compareWithRow As DataRow) As Boolean
+	Public Function CostLinesExist(compareWithRow As DataRow) As Boolean Implements DorleZa.Interfaces.IOperationalCostClass.CostLinesExist
 		Dim filterArgs = New CreditNoteOperationalCost.FilterArguments
 		filterArgs.CreditNoteId("=") = ID
 		For Each map In Util.ZipColumnsAndValues(compareWithRow)
@@ -1854,7 +1854,7 @@ Partial Public Class CreditNote
 		MyBase.SetDbTransaction(tran)
 	End Sub
 
-	Public Function FetchCostCalculationData(creditNoteIds As List(Of Integer)) As DataTable
+	Public Function FetchCostCalculationData(creditNoteIds As List(Of Integer)) As DataTable Implements DorleZa.Interfaces.IOperationalCostClass.FetchCostCalculationData
 
 		' HarvestDate and PackedOnDate are cut to midnight, so packs from the same day group
 		' together; 14:35 on a day becomes 00:00 of that day. CountOfPacks counts distinct

@@ -84,10 +84,12 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             MyBase.OldId = value
         End Set
     End Property
-    Public Overloads Function GetPropertyValue(propertyName As String, defaultValue As Object) As Object Implements IDataObject.GetPropertyValue
+    Public Overloads Function GetPropertyValue(propertyName As String, defaultValue As Object) As Object Implements IBulkTransactionClass.GetPropertyValue
         Return MyBase.GetPropertyValue(propertyName, defaultValue)
     End Function
-    Public ReadOnly Property BroadcastClass() As Boolean
+    Public Property LookupField As String Implements IBulkTransactionClass.LookupField
+
+    Public ReadOnly Property BroadcastClass() As Boolean Implements IBulkTransactionClass.BroadcastClass
         Get
             Return False
         End Get
@@ -100,7 +102,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             MyBase.ClassNameAsWords = value
         End Set
     End Property
-    Public Function LookupFields() As Dictionary(Of String, DbType)
+    Public Function LookupFields() As Dictionary(Of String, DbType) Implements IBulkTransactionClass.LookupFields
         Dim lst As New Dictionary(Of String, DbType)
         lst.Add(FieldNames.CreditNoteId, DbType.Int32)
         lst.Add(DISPLAY_FIELDNAME, DbType.Int32)

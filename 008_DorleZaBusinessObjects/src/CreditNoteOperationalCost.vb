@@ -1580,10 +1580,10 @@ INNER JOIN dbo.[Vendor] ON [dbo].[CreditNoteOperationalCost].[VendorId] = dbo.[V
     End Sub
 
     ''' <summary>
-    ''' ParentId is CreditNoteId under the ICharacteristicParent name, so setting it moves the line
+    ''' ParentId is another name for CreditNoteId, so setting it moves the line
     ''' to another credit note.
     ''' </summary>
-    Public Property ParentId As Integer Implements Interfaces.ICharacteristicParent.ParentId
+    Public Property ParentId As Integer
         Get
             Return CreditNoteId
         End Get
@@ -1869,7 +1869,7 @@ INNER JOIN dbo.[Vendor] ON [dbo].[CreditNoteOperationalCost].[VendorId] = dbo.[V
     ''' </summary>
     ''' <param name="costIds">Collection of ID's to be converted to CreditNoteIds</param>
     ''' <returns>Collection of CreditNoteIds</returns>
-    Public Function FetchParentIds(costIds As IEnumerable(Of Integer)) As DorleZa.Interfaces.Structures.ReturnValue(Of IEnumerable(Of Integer))
+    Public Function FetchParentIds(costIds As IEnumerable(Of Integer)) As DorleZa.Interfaces.Structures.ReturnValue(Of IEnumerable(Of Integer)) Implements Interfaces.ICharacteristicParent.FetchParentIds
         Try
 
             Dim creditRecords As New DataTable
@@ -1892,7 +1892,7 @@ INNER JOIN dbo.[Vendor] ON [dbo].[CreditNoteOperationalCost].[VendorId] = dbo.[V
         End Try
     End Function
 
-    Public Function GetBusinessObject(objectId As Integer) As Torvovia.Core.BaseBusinessClass
+    Public Function GetBusinessObject(objectId As Integer) As Torvovia.Core.BaseBusinessClass Implements Interfaces.ICharacteristicParent.GetBusinessObject
         Dim BusinessObject As New CreditNoteOperationalCost(mSysArgs, mDbTransaction)
         BusinessObject.OpenRecord(objectId)
         Return BusinessObject

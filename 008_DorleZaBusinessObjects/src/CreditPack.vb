@@ -77,7 +77,7 @@ Public Class CreditPack
         End Set
     End Property
 
-    Public ReadOnly Property BroadcastClass As Boolean Implements IDataObject.BroadcastClass
+    Public ReadOnly Property BroadcastClass As Boolean Implements IBulkTransactionClass.BroadcastClass
         Get
             Return False
         End Get
@@ -94,7 +94,7 @@ Public Class CreditPack
     End Property
 
 
-    Public Overloads Function GetPropertyValue(ByVal propertyName As String, ByVal defaultValue As Object) As Object Implements IDataObject.GetPropertyValue
+    Public Overloads Function GetPropertyValue(ByVal propertyName As String, ByVal defaultValue As Object) As Object Implements IBulkTransactionClass.GetPropertyValue
 
         Return MyBase.GetPropertyValue(propertyName, defaultValue)
     End Function

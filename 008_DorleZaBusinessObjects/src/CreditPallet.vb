@@ -52,7 +52,7 @@ Implements DorleZa.Interfaces.IBulkTransactionClass
     Public SkipDbUniquesness As Boolean
 
 #Region "Properites overridden from base class"
-    Public Property LookupField() As String
+    Public Property LookupField() As String Implements DorleZa.Interfaces.IBulkTransactionClass.LookupField
         Get
             Throw New NotImplementedException
         End Get
@@ -72,7 +72,7 @@ Implements DorleZa.Interfaces.IBulkTransactionClass
     End Property
 
 
-    Public ReadOnly Property BroadcastClass As Boolean
+    Public ReadOnly Property BroadcastClass As Boolean Implements DorleZa.Interfaces.IBulkTransactionClass.BroadcastClass
         Get
             Return False
         End Get
@@ -91,7 +91,7 @@ Implements DorleZa.Interfaces.IBulkTransactionClass
         Return MyBase.GetPropertyValue(propertyName, defaultValue)
     End Function
 
-    Public Function LookupFields() As Dictionary(Of String, DbType)
+    Public Function LookupFields() As Dictionary(Of String, DbType) Implements DorleZa.Interfaces.IBulkTransactionClass.LookupFields
         Return New Dictionary(Of String, DbType) From {{"PalletId", DbType.String}, {DISPLAY_FIELDNAME, DbType.Int32}}
     End Function
 

@@ -1306,7 +1306,7 @@ Public Class [CustomFileFormatMapping]
 			Dim filterArguments As New FilterArguments()
 			filterArguments.CustomFileFormatId = Me.CustomFileFormatId
 			filterArguments.ColumnName = Me.ColumnName
-			filterArguments("<>") = CInt(ID)
+			filterArguments.Id("<>") = CInt(ID)
 			Dim count As Integer
 			Using cmd As DbCommand = CreateCommand(mDb, mDbTransaction, filterArguments, "SELECT COUNT(CustomFileFormatMappingId) AS Tally FROM [dbo].[CustomFileFormatMapping] ")
 				count = ExecuteScalar(Of Integer)(mSysArgs, mDbTransaction, cmd, 0)

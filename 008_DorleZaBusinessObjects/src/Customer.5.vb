@@ -37,7 +37,7 @@ Partial Public Class Customer
         End If
 
         Dim ClassName As String = Me.ClassNameAsWords
-        Dim CreditLimit As New CreditLimit(mSysArgs, MydbTransaction)
+        Dim CreditLimit As New CreditLimit(mSysArgs, mDbTransaction)
         ' CInt(value) throws if value cannot be turned into an Integer or falls outside its range.
         ' Each count is taken as of Now.
         Dim CreditLimitCount As Integer = CreditLimit.RecordCountByCustomerId(CInt(value), Now)
@@ -47,113 +47,113 @@ Partial Public Class Customer
             ' delete", ending in a CR/LF so the lines stack.
             mr.ErrorMessage += ClassName & " is currently assigned to " & CreditLimitCount & " " & CreditLimit.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
         End If
-        Dim CustomerMobileProduct As New CustomerMobileProduct(mSysArgs, MydbTransaction)
+        Dim CustomerMobileProduct As New CustomerMobileProduct(mSysArgs, mDbTransaction)
         Dim CustomerMobileProductCount As Integer = CustomerMobileProduct.RecordCountByCustomerId(CInt(value), Now)
         If CustomerMobileProductCount > 0 Then
             mr.ErrorMessage += ClassName & " is currently assigned to " & CustomerMobileProductCount & " " & CustomerMobileProduct.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
         End If
-        Dim CustomerMobileProductAttribute As New CustomerMobileProductAttribute(mSysArgs, MydbTransaction)
+        Dim CustomerMobileProductAttribute As New CustomerMobileProductAttribute(mSysArgs, mDbTransaction)
         Dim CustomerMobileProductAttributeCount As Integer = CustomerMobileProductAttribute.RecordCountByCustomerId(CInt(value), Now)
         If CustomerMobileProductAttributeCount > 0 Then
             mr.ErrorMessage += ClassName & " is currently assigned to " & CustomerMobileProductAttributeCount & " " & CustomerMobileProductAttribute.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
         End If
-        Dim CustomerPackagingMaterialSummary As New CustomerPackagingMaterialSummary(mSysArgs, MydbTransaction)
+        Dim CustomerPackagingMaterialSummary As New CustomerPackagingMaterialSummary(mSysArgs, mDbTransaction)
         Dim CustomerPackagingMaterialSummaryCount As Integer = CustomerPackagingMaterialSummary.RecordCountByCustomerId(CInt(value), Now)
         If CustomerPackagingMaterialSummaryCount > 0 Then
             mr.ErrorMessage += ClassName & " is currently assigned to " & CustomerPackagingMaterialSummaryCount & " " & CustomerPackagingMaterialSummary.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
         End If
-        Dim CustomerPlanLine As New CustomerPlanLine(mSysArgs, MydbTransaction)
+        Dim CustomerPlanLine As New CustomerPlanLine(mSysArgs, mDbTransaction)
         Dim CustomerPlanLineCount As Integer = CustomerPlanLine.RecordCountByCustomerId(CInt(value), Now)
         If CustomerPlanLineCount > 0 Then
             mr.ErrorMessage += ClassName & " is currently assigned to " & CustomerPlanLineCount & " " & CustomerPlanLine.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
         End If
-        Dim CustomerProductPricing As New CustomerProductPricing(mSysArgs, MydbTransaction)
+        Dim CustomerProductPricing As New CustomerProductPricing(mSysArgs, mDbTransaction)
         Dim CustomerProductPricingCount As Integer = CustomerProductPricing.RecordCountByCustomerId(CInt(value), Now)
         If CustomerProductPricingCount > 0 Then
             mr.ErrorMessage += ClassName & " is currently assigned to " & CustomerProductPricingCount & " " & CustomerProductPricing.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
         End If
-        Dim CustomerToSubCustomer As New CustomerToSubCustomer(mSysArgs, MydbTransaction)
+        Dim CustomerToSubCustomer As New CustomerToSubCustomer(mSysArgs, mDbTransaction)
         Dim CustomerToSubCustomerCount As Integer = CustomerToSubCustomer.RecordCountByCustomerId(CInt(value), Now)
         If CustomerToSubCustomerCount > 0 Then
             mr.ErrorMessage += ClassName & " is currently assigned to " & CustomerToSubCustomerCount & " " & CustomerToSubCustomer.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
         End If
-        Dim DefaultTransportCost As New DefaultTransportCost(mSysArgs, MydbTransaction)
+        Dim DefaultTransportCost As New DefaultTransportCost(mSysArgs, mDbTransaction)
         Dim DefaultTransportCostCount As Integer = DefaultTransportCost.RecordCountByCustomerId(CInt(value), Now)
         If DefaultTransportCostCount > 0 Then
             mr.ErrorMessage += ClassName & " is currently assigned to " & DefaultTransportCostCount & " " & DefaultTransportCost.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
         End If
-        Dim EntityAddress As New EntityAddress(mSysArgs, MydbTransaction)
+        Dim EntityAddress As New EntityAddress(mSysArgs, mDbTransaction)
         Dim EntityAddressCount As Integer = EntityAddress.RecordCountByCustomerId(CInt(value), Now)
         If EntityAddressCount > 0 Then
             mr.ErrorMessage += ClassName & " is currently assigned to " & EntityAddressCount & " " & EntityAddress.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
         End If
-        Dim FreightLeg As New FreightLeg(mSysArgs, MydbTransaction)
+        Dim FreightLeg As New FreightLeg(mSysArgs, mDbTransaction)
         Dim FreightLegCount As Integer = FreightLeg.RecordCountByCustomerId(CInt(value), Now)
         If FreightLegCount > 0 Then
             mr.ErrorMessage += ClassName & " is currently assigned to " & FreightLegCount & " " & FreightLeg.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
         End If
-        Dim FreightLegTemplate As New FreightLegTemplate(mSysArgs, MydbTransaction)
+        Dim FreightLegTemplate As New FreightLegTemplate(mSysArgs, mDbTransaction)
         Dim FreightLegTemplateCount As Integer = FreightLegTemplate.RecordCountByCustomerId(CInt(value), Now)
         If FreightLegTemplateCount > 0 Then
             mr.ErrorMessage += ClassName & " is currently assigned to " & FreightLegTemplateCount & " " & FreightLegTemplate.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
         End If
-        Dim MarketVarietyDocs As New MarketVarietyDocs(mSysArgs, MydbTransaction)
+        Dim MarketVarietyDocs As New MarketVarietyDocs(mSysArgs, mDbTransaction)
         Dim MarketVarietyDocsCount As Integer = MarketVarietyDocs.RecordCountByCustomerId(CInt(value), Now)
         If MarketVarietyDocsCount > 0 Then
             mr.ErrorMessage += ClassName & " is currently assigned to " & MarketVarietyDocsCount & " " & MarketVarietyDocs.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
         End If
-        Dim Order As New Order(mSysArgs, MydbTransaction)
+        Dim Order As New Order(mSysArgs, mDbTransaction)
         Dim OrderCount As Integer = Order.RecordCountByCustomerId(CInt(value), Now)
         If OrderCount > 0 Then
             mr.ErrorMessage += ClassName & " is currently assigned to " & OrderCount & " " & Order.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
         End If
-        Dim OrderTemplate As New OrderTemplate(mSysArgs, MydbTransaction)
+        Dim OrderTemplate As New OrderTemplate(mSysArgs, mDbTransaction)
         Dim OrderTemplateCount As Integer = OrderTemplate.RecordCountByCustomerId(CInt(value), Now)
         If OrderTemplateCount > 0 Then
             mr.ErrorMessage += ClassName & " is currently assigned to " & OrderTemplateCount & " " & OrderTemplate.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
         End If
-        Dim OrderVersion As New OrderVersion(mSysArgs, MydbTransaction)
+        Dim OrderVersion As New OrderVersion(mSysArgs, mDbTransaction)
         Dim OrderVersionCount As Integer = OrderVersion.RecordCountByCustomerId(CInt(value), Now)
         If OrderVersionCount > 0 Then
             mr.ErrorMessage += ClassName & " is currently assigned to " & OrderVersionCount & " " & OrderVersion.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
         End If
-        Dim PaymentPoolCustomer As New PaymentPoolCustomer(mSysArgs, MydbTransaction)
+        Dim PaymentPoolCustomer As New PaymentPoolCustomer(mSysArgs, mDbTransaction)
         Dim PaymentPoolCustomerCount As Integer = PaymentPoolCustomer.RecordCountByCustomerId(CInt(value), Now)
         If PaymentPoolCustomerCount > 0 Then
             mr.ErrorMessage += ClassName & " is currently assigned to " & PaymentPoolCustomerCount & " " & PaymentPoolCustomer.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
         End If
-        Dim ProductToCustomer As New ProductToCustomer(mSysArgs, MydbTransaction)
+        Dim ProductToCustomer As New ProductToCustomer(mSysArgs, mDbTransaction)
         Dim ProductToCustomerCount As Integer = ProductToCustomer.RecordCountByCustomerId(CInt(value), Now)
         If ProductToCustomerCount > 0 Then
             mr.ErrorMessage += ClassName & " is currently assigned to " & ProductToCustomerCount & " " & ProductToCustomer.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
         End If
-        Dim PurchaseOrderImportFile As New PurchaseOrderImportFile(mSysArgs, MydbTransaction)
+        Dim PurchaseOrderImportFile As New PurchaseOrderImportFile(mSysArgs, mDbTransaction)
         Dim PurchaseOrderImportFileCount As Integer = PurchaseOrderImportFile.RecordCountByCustomerId(CInt(value), Now)
         If PurchaseOrderImportFileCount > 0 Then
             mr.ErrorMessage += ClassName & " is currently assigned to " & PurchaseOrderImportFileCount & " " & PurchaseOrderImportFile.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
         End If
-        Dim ServiceInvoice As New ServiceInvoice(mSysArgs, MydbTransaction)
+        Dim ServiceInvoice As New ServiceInvoice(mSysArgs, mDbTransaction)
         Dim ServiceInvoiceCount As Integer = ServiceInvoice.RecordCountByCustomerId(CInt(value), Now)
         If ServiceInvoiceCount > 0 Then
             mr.ErrorMessage += ClassName & " is currently assigned to " & ServiceInvoiceCount & " " & ServiceInvoice.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
         End If
-        Dim ServiceInvoiceTemplateDefault As New ServiceInvoiceTemplateDefault(mSysArgs, MydbTransaction)
+        Dim ServiceInvoiceTemplateDefault As New ServiceInvoiceTemplateDefault(mSysArgs, mDbTransaction)
         Dim ServiceInvoiceTemplateDefaultCount As Integer = ServiceInvoiceTemplateDefault.RecordCountByCustomerId(CInt(value), Now)
         If ServiceInvoiceTemplateDefaultCount > 0 Then
             mr.ErrorMessage += ClassName & " is currently assigned to " & ServiceInvoiceTemplateDefaultCount & " " & ServiceInvoiceTemplateDefault.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
         End If
-        Dim TransPack As New TransPack(mSysArgs, MydbTransaction)
+        Dim TransPack As New TransPack(mSysArgs, mDbTransaction)
         ' TransPack and TransPallet are counted without the Now argument, unlike the other tables.
         Dim TransPackCount As Integer = TransPack.RecordCountByCustomerId(CInt(value))
         If TransPackCount > 0 Then
             mr.ErrorMessage += ClassName & " is currently assigned to " & TransPackCount & " " & TransPack.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
         End If
-        Dim TransPallet As New TransPallet(mSysArgs, MydbTransaction)
+        Dim TransPallet As New TransPallet(mSysArgs, mDbTransaction)
         Dim TransPalletCount As Integer = TransPallet.RecordCountByCustomerId(CInt(value))
         If TransPalletCount > 0 Then
             mr.ErrorMessage += ClassName & " is currently assigned to " & TransPalletCount & " " & TransPallet.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
         End If
-        Dim TwoIcCustomerPackagingSupplierAccount As New TwoIcCustomerPackagingSupplierAccount(mSysArgs, MydbTransaction)
+        Dim TwoIcCustomerPackagingSupplierAccount As New TwoIcCustomerPackagingSupplierAccount(mSysArgs, mDbTransaction)
         Dim TwoIcCustomerPackagingSupplierAccountCount As Integer = TwoIcCustomerPackagingSupplierAccount.RecordCountByCustomerId(CInt(value), Now)
         If TwoIcCustomerPackagingSupplierAccountCount > 0 Then
             mr.ErrorMessage += ClassName & " is currently assigned to " & TwoIcCustomerPackagingSupplierAccountCount & " " & TwoIcCustomerPackagingSupplierAccount.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
@@ -213,7 +213,7 @@ Partial Public Class Customer
         Try
 
             ' Customer Plan Line
-            Dim CustomerPlanLine As New BusinessObjects.CustomerPlanLine(mSysArgs, MydbTransaction)
+            Dim CustomerPlanLine As New BusinessObjects.CustomerPlanLine(mSysArgs, mDbTransaction)
             ' Copies this object's EnforceDelete onto the child so it deletes in the same mode.
             ' Every child below repeats this step.
             CustomerPlanLine.EnforceDelete = EnforceDelete
@@ -223,7 +223,7 @@ Partial Public Class Customer
             End If
 
             ' Customer Product Pricing
-            Dim CustomerProductPricing As New BusinessObjects.CustomerProductPricing(mSysArgs, MydbTransaction)
+            Dim CustomerProductPricing As New BusinessObjects.CustomerProductPricing(mSysArgs, mDbTransaction)
             CustomerProductPricing.EnforceDelete = EnforceDelete
             Dim CustomerProductPricingResult As IMethodResult = CustomerProductPricing.DeleteRecordsByCustomerId(CInt(value), broadCastEvents, ignoreWarnings)
             If CustomerProductPricingResult.Result <> IMethodResult.MethodResultStatus.Okay Then
@@ -231,7 +231,7 @@ Partial Public Class Customer
             End If
 
             ' Default Transport Cost
-            Dim DefaultTransportCost As New BusinessObjects.DefaultTransportCost(mSysArgs, MydbTransaction)
+            Dim DefaultTransportCost As New BusinessObjects.DefaultTransportCost(mSysArgs, mDbTransaction)
             DefaultTransportCost.EnforceDelete = EnforceDelete
             Dim DefaultTransportCostResult As IMethodResult = DefaultTransportCost.DeleteRecordsByCustomerId(CInt(value), broadCastEvents, ignoreWarnings)
             If DefaultTransportCostResult.Result <> IMethodResult.MethodResultStatus.Okay Then
@@ -239,7 +239,7 @@ Partial Public Class Customer
             End If
 
             ' Market Variety Docs
-            Dim MarketVarietyDocs As New BusinessObjects.MarketVarietyDocs(mSysArgs, MydbTransaction)
+            Dim MarketVarietyDocs As New BusinessObjects.MarketVarietyDocs(mSysArgs, mDbTransaction)
             MarketVarietyDocs.EnforceDelete = EnforceDelete
             Dim MarketVarietyDocsResult As IMethodResult = MarketVarietyDocs.DeleteRecordsByCustomerId(CInt(value), broadCastEvents, ignoreWarnings)
             If MarketVarietyDocsResult.Result <> IMethodResult.MethodResultStatus.Okay Then
@@ -247,7 +247,7 @@ Partial Public Class Customer
             End If
 
             ' Order Template
-            Dim OrderTemplate As New BusinessObjects.OrderTemplate(mSysArgs, MydbTransaction)
+            Dim OrderTemplate As New BusinessObjects.OrderTemplate(mSysArgs, mDbTransaction)
             OrderTemplate.EnforceDelete = EnforceDelete
             Dim OrderTemplateResult As IMethodResult = OrderTemplate.DeleteRecordsByCustomerId(CInt(value), broadCastEvents, ignoreWarnings)
             If OrderTemplateResult.Result <> IMethodResult.MethodResultStatus.Okay Then
@@ -255,7 +255,7 @@ Partial Public Class Customer
             End If
 
             ' Payment Pool Customer
-            Dim PaymentPoolCustomer As New BusinessObjects.PaymentPoolCustomer(mSysArgs, MydbTransaction)
+            Dim PaymentPoolCustomer As New BusinessObjects.PaymentPoolCustomer(mSysArgs, mDbTransaction)
             PaymentPoolCustomer.EnforceDelete = EnforceDelete
             Dim PaymentPoolCustomerResult As IMethodResult = PaymentPoolCustomer.DeleteRecordsByCustomerId(CInt(value), broadCastEvents, ignoreWarnings)
             If PaymentPoolCustomerResult.Result <> IMethodResult.MethodResultStatus.Okay Then
@@ -263,7 +263,7 @@ Partial Public Class Customer
             End If
 
             ' Product To Customer
-            Dim ProductToCustomer As New BusinessObjects.ProductToCustomer(mSysArgs, MydbTransaction)
+            Dim ProductToCustomer As New BusinessObjects.ProductToCustomer(mSysArgs, mDbTransaction)
             ProductToCustomer.EnforceDelete = EnforceDelete
             Dim ProductToCustomerResult As IMethodResult = ProductToCustomer.DeleteRecordsByCustomerId(CInt(value), broadCastEvents, ignoreWarnings)
             If ProductToCustomerResult.Result <> IMethodResult.MethodResultStatus.Okay Then

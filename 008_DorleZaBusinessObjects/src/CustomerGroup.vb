@@ -2396,7 +2396,7 @@ Public Class CustomerGroup
 
 #Region "Functions"
 
-    Public Overrides Property ID As Object
+    Public Overrides Property ID As Object Implements IFileImportObjectValidator.ID
 
         Get
             ' A DBNull id reads as 0, the value OpenRecord and RecordData treat as no record.

@@ -229,9 +229,9 @@ Public Class DALVATROPackLabelDefinition
         ' TCP/IP printers get the full template layout, while EvdaNia printers get the template's
         ' EvdaniaLabelId instead.
         Select Case args.PrinterType
-            Case Torvovia.Interfaces.Enumerators.PrinterType.PrinterTypeIndex.TcpIp
+            Case PrinterType.PrinterTypeIndex.TcpIp
                 palletLabel.LabelDefinition = labelTemplate.TemplateLayout
-            Case Torvovia.Interfaces.Enumerators.PrinterType.PrinterTypeIndex.EvdaNia
+            Case PrinterType.PrinterTypeIndex.EvdaNia
                 palletLabel.LabelDefinition = labelTemplate.EvdaniaLabelId
             Case Else
                 Throw New Exception("Printer type not supported")

@@ -2071,7 +2071,7 @@ DespatchPack.PackId in ( {2} )"
     ''' sub-variety for cost calculation. CountOfPacks counts distinct packs and WeightOfPacks
     ''' sums their weights per group.
     ''' </summary>
-    Public Function FetchCostCalculationData(debitNoteIds As List(Of Integer)) As DataTable
+    Public Function FetchCostCalculationData(debitNoteIds As List(Of Integer)) As DataTable Implements IOperationalCostClass.FetchCostCalculationData
         ' Harvest and packed dates are cut to midnight with DATEADD(dd, 0, DATEDIFF(dd, 0,
         ' ...)). As a result, packs harvested hours apart on the same day fall into one group,
         ' and CountOfPacks and WeightOfPacks sum across them. The joins use trailing ON

@@ -119,7 +119,7 @@ Public Class DebitNoteLine
         Return datTable
     End Function
 
-    Public Function BulkUpdate(ByVal updateParameters As Dictionary(Of String, Object), ByVal args As IFilterArguments) As IMethodResult
+    Public Function BulkUpdate(ByVal updateParameters As Dictionary(Of String, Object), ByVal args As IFilterArguments) As IMethodResult Implements DorleZa.Interfaces.IBulkTransactionClass.BulkUpdate
         Try
             Dim UpdateString As String = String.Empty
             Dim UpdateList As New List(Of String)

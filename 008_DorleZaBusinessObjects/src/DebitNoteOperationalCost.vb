@@ -648,7 +648,7 @@ Public Class DebitNoteOperationalCost
         InitDataRow(dataRow, datRow, DebitNoteOperationalCost.FieldNames.ToArray())
     End Sub
     Public Function GetIdByCode(value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
     Public Overrides Function GetFieldNames() As String()
         Return DebitNoteOperationalCost.FieldNames.ToArray()
@@ -1862,7 +1862,7 @@ INNER JOIN dbo.[Vendor] ON [dbo].[DebitNoteOperationalCost].[VendorId] = dbo.[Ve
     'RS_INFO_BELOW
     ' AdHoc code for handling INterface
     'RS_INFO_ABOVE
-    Public Property ParentId As Integer Implements ICharacteristicParent.ParentId
+    Public Property ParentId As Integer
         Get
             ' ParentId is an alias for DebitNoteId; setting it moves the cost to another debit
             ' note.
@@ -1873,7 +1873,7 @@ INNER JOIN dbo.[Vendor] ON [dbo].[DebitNoteOperationalCost].[VendorId] = dbo.[Ve
         End Set
     End Property
 
-    Public Function FetchParentIds(ByVal costIds As IEnumerable(Of Integer)) As ReturnValue(Of IEnumerable(Of Integer))
+    Public Function FetchParentIds(ByVal costIds As IEnumerable(Of Integer)) As ReturnValue(Of IEnumerable(Of Integer)) Implements ICharacteristicParent.FetchParentIds
         Dim result As IEnumerable(Of Integer)
         Try
             Dim response = New DataTable

@@ -61,7 +61,9 @@ Public Class DebitPack
         End Set
     End Property
 
-    Public ReadOnly Property BroadcastClass As Boolean
+    Public Property LookupField As String Implements IBulkTransactionClass.LookupField
+
+    Public ReadOnly Property BroadcastClass As Boolean Implements IBulkTransactionClass.BroadcastClass
         Get
             Return False
         End Get
@@ -99,7 +101,7 @@ Public Class DebitPack
         Return Tab
     End Function
 
-    Public Function BulkUpdate(updateParameters As Dictionary(Of String, Object), args As IFilterArguments) As IMethodResult
+    Public Function BulkUpdate(updateParameters As Dictionary(Of String, Object), args As IFilterArguments) As IMethodResult Implements IBulkTransactionClass.BulkUpdate
         Try
             Dim updateSQL As String = String.Empty
             Dim fieldsToUpdate As New List(Of String)
@@ -490,7 +492,7 @@ Public Class DebitPack
     End Sub
 
     Public Function GetIdByCode(ByVal value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 
 

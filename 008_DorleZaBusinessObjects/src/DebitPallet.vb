@@ -76,7 +76,7 @@ Const LIST_SQL_ORDER_BY As String = " ORDER BY DebitNoteId"
         End Select
     End Function
 
-    Public Property LookupField As String Implements IDataObject.LookupField
+    Public Property LookupField As String Implements IBulkTransactionClass.LookupField
     Get
             Throw New NotImplementedException()
         End Get
@@ -94,7 +94,7 @@ Const LIST_SQL_ORDER_BY As String = " ORDER BY DebitNoteId"
         End Set
     End Property
 
-    Public ReadOnly Property BroadcastClass As Boolean
+    Public ReadOnly Property BroadcastClass As Boolean Implements IBulkTransactionClass.BroadcastClass
     Get
         Return False
     End Get
@@ -110,12 +110,12 @@ Const LIST_SQL_ORDER_BY As String = " ORDER BY DebitNoteId"
     End Property
 
 
-    Public Overloads Function GetPropertyValue(ByVal propertyName As String, ByVal defaultValue As Object) As Object Implements IDataObject.GetPropertyValue
+    Public Overloads Function GetPropertyValue(ByVal propertyName As String, ByVal defaultValue As Object) As Object Implements IBulkTransactionClass.GetPropertyValue
         Return MyBase.GetPropertyValue(propertyName, defaultValue)
     End Function
 
 #Region "BulkOperations"
-    Public Function LookupFields() As Dictionary(Of String, DbType) Implements IDataObject.LookupFields
+    Public Function LookupFields() As Dictionary(Of String, DbType) Implements IBulkTransactionClass.LookupFields
         Dim fields As New Dictionary(Of String, DbType)
         fields.Add("PalletId", DbType.String)
         fields.Add("DebitNoteId", DbType.Int32)

@@ -369,7 +369,7 @@ Public Class DeletedPack
 
     ''' <summary> Gets IDs matching code. </summary>
     Public Function GetIdByCode(ByVal value As String) As Integer
-        Return Me.GetIdByCode(Of System.Int32)(value)
+        Return MyBase.GetIdByCode(Of System.Int32)(value)
     End Function
 
     Public Overrides Function GetFieldNames() As String()

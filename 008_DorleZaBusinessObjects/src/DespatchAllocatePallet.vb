@@ -370,7 +370,7 @@ Required(ErrorMessage:="Pallet is required"), _
 
 #Region " GET RECORD ID FROM CODE "
     Public Function GetIdByCode(ByVal value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 #End Region
 

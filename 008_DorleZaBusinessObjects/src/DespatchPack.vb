@@ -77,7 +77,7 @@ Imports System.ComponentModel
     End Function
 
 
-    Public Property LookupField() As String Implements IDataObject.LookupField
+    Public Property LookupField() As String Implements IBulkTransactionClass.LookupField
         '
         Get
             Throw New NotImplementedException
@@ -105,7 +105,7 @@ Imports System.ComponentModel
         Return MyBase.GetPropertyValue(propertyName, defaultValue)
     End Function
 
-    Public Shadows ReadOnly Property BroadcastClass() As Boolean Implements IDataObject.BroadcastClass
+    Public Shadows ReadOnly Property BroadcastClass() As Boolean Implements IBulkTransactionClass.BroadcastClass
         '
         Get
             Return True
@@ -123,7 +123,7 @@ Imports System.ComponentModel
         End Set
     End Property
 
-    Public Shadows Function LookupFields() As Generic.Dictionary(Of String, System.Data.DbType) Implements IDataObject.LookupFields
+    Public Shadows Function LookupFields() As Generic.Dictionary(Of String, System.Data.DbType) Implements IBulkTransactionClass.LookupFields
         '
         Dim mReturn As Generic.Dictionary(Of String, System.Data.DbType)
         '
@@ -156,7 +156,7 @@ Imports System.ComponentModel
     ''' check, audit or broadcast, and leaves this object's DataRow untouched. Failures come
     ''' back as a MethodResult, not as exceptions.
     ''' </summary>
-    Function BulkUpdate(updateParameters As Dictionary(Of String, Object), args As IFilterArguments) As IMethodResult
+    Function BulkUpdate(updateParameters As Dictionary(Of String, Object), args As IFilterArguments) As IMethodResult Implements IBulkTransactionClass.BulkUpdate
         '
         Try
             '

@@ -60,11 +60,13 @@ Public Class DespatchPallet
             MyBase.OldId = Value
         End Set
     End Property
-    Public Overloads Function GetPropertyValue(propertyName As String, defaultValue As Object) As Object Implements Torvovia.Interfaces.IDataObject.GetPropertyValue
+    Public Overloads Function GetPropertyValue(propertyName As String, defaultValue As Object) As Object Implements IBulkTransactionClass.GetPropertyValue
         Return MyBase.GetPropertyValue(propertyName, defaultValue)
     End Function
 
-    Public ReadOnly Property BroadcastClass() As Boolean Implements IDataObject.BroadcastClass
+    Public Property LookupField As String Implements IBulkTransactionClass.LookupField
+
+    Public ReadOnly Property BroadcastClass() As Boolean Implements IBulkTransactionClass.BroadcastClass
         Get
             Return True
         End Get
@@ -77,7 +79,7 @@ Public Class DespatchPallet
             MyBase.ClassNameAsWords = value
         End Set
     End Property
-    Public Function LookupFields() As System.Collections.Generic.Dictionary(Of String, System.Data.DbType) Implements Torvovia.Interfaces.IDataObject.LookupFields
+    Public Function LookupFields() As System.Collections.Generic.Dictionary(Of String, System.Data.DbType) Implements IBulkTransactionClass.LookupFields
         Return New Dictionary(Of String, DbType) _
         From
         {
@@ -85,14 +87,14 @@ Public Class DespatchPallet
             {"PalletId", DbType.Int32}
         }
     End Function
-    Public Function GetDataTableForBulkInsert() As DataTable Implements IDataObject.GetDataTableForBulkInsert
+    Public Function GetDataTableForBulkInsert() As DataTable Implements IBulkTransactionClass.GetDataTableForBulkInsert
         Dim dTable As DataTable
         dTable = CreateDataRow.Table.Clone
         dTable.Columns.Remove("ConcurTimeStamp")
         dTable.Columns.Remove("CreatedDateTime")
         Return dTable
     End Function
-    Public Function BulkUpdate(ByVal updateParameters As Dictionary(Of String, Object), ByVal args As Torvovia.Interfaces.IFilterArguments) As Torvovia.Interfaces.IMethodResult Implements Torvovia.Interfaces.IDataObject.BulkUpdate
+    Public Function BulkUpdate(ByVal updateParameters As Dictionary(Of String, Object), ByVal args As Torvovia.Interfaces.IFilterArguments) As Torvovia.Interfaces.IMethodResult Implements IBulkTransactionClass.BulkUpdate
 
         Dim rslt As IMethodResult
         Try
@@ -324,7 +326,7 @@ Public Class DespatchPallet
         InitDataRow(dataRow, newDataRow, FieldNames.ToArray())
     End Sub
     Public Function GetIdByCode(ByVal value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
     Public Overrides Function GetFieldNames() As String() Implements Torvovia.Interfaces.IDataObject.GetFieldNames
         Return FieldNames.ToArray()
@@ -750,7 +752,7 @@ Public Class DespatchPallet
         Return FetchListForComboControl(filterArgs, fetchList, listSql, orderBy, limit)
 
     End Function
-    Public Overridable Function FetchListTestUnique(datTable As DataTable, row As DataRow) As Boolean Implements Torvovia.Interfaces.IDataObject.FetchListTestUnique
+    Public Overridable Function FetchListTestUnique(datTable As DataTable, row As DataRow) As Boolean
         Dim testFields() As String = {}
         testFields = GetMappedFieldNames(testFields)
         Return Data.IsRecordUniqueInDataTable(datTable, row, testFields)

@@ -751,8 +751,8 @@ Public Class DespatchPalletSummary
                     End If
                     ' The new timestamp must be stored here, otherwise the next update would
                     ' compare against the old value and report a concurrency conflict.
-                    If ConcurrencyFieldName.Length > 0 Then
-                        mDataRow.Item(ConcurrencyFieldName) = mDb.GetParameterValue(myDbCommand, "ConcurTimeStamp")
+                    If ConcurTimeStampFieldName.Length > 0 Then
+                        mDataRow.Item(ConcurTimeStampFieldName) = mDb.GetParameterValue(myDbCommand, "ConcurTimeStamp")
                     End If
                     Me.SaveRecordAudit(action)
                     ' The row is marked unchanged only after the write, readback and audit
@@ -942,7 +942,7 @@ Public Class DespatchPalletSummary
 
     Protected Overridable Sub ValidateRecordUsingDatabase(ByVal errors As List(Of IValidateRecordResult))
         If Not IsTimeStampCurrent() Then
-            errors.Add(New ValidateRecordResult(ConcurrencyFieldName, ConcurrencyErrorMessage))
+            errors.Add(New ValidateRecordResult(ConcurTimeStampFieldName, ConcurrencyErrorMessage))
         End If
     End Sub
 
@@ -952,7 +952,7 @@ Public Class DespatchPalletSummary
     ''' </summary>
     Public Overrides Function IsTimeStampCurrent() As Boolean
         ' Test if the Record has been updated.
-        If ConcurrencyFieldName.Length = 0 Then
+        If ConcurTimeStampFieldName.Length = 0 Then
             Return True
         End If
         Dim filterArgs As New FilterArguments

@@ -2024,7 +2024,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         Return datTable
     End Function
 
-    Private Function GetPropertyValue(propertyName As String, defaultValue As Object) As Object Implements IBulkTransactionClass.GetPropertyValue
+    Private Function GetPropertyValue(propertyName As String, defaultValue As Object) As Object
         Throw New NotImplementedException
     End Function
 

@@ -424,9 +424,9 @@ Public Overrides Overloads Function SaveRecord(broadCastEvents As Boolean) As IM
   Dim Action As zalbeRexAction
 
   If mbIsNew Then
-    Action = zalbeRexAction.Add
+    Action = IObjectEvents.zalbeRexAction.Add
   Else
-    Action = zalbeRexAction.Update
+    Action = IObjectEvents.zalbeRexAction.Update
   End If
 
   ' Server and console clients hand the whole save to DalvaVanProvider and return here. The
@@ -775,7 +775,7 @@ Public Overrides Overloads Function DeleteRecord(value As Object, broadCastEvent
 
       Dim MR As New MethodResult
       If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, MR.ErrorMessage) Then
-        If broadCastEvents Then Broadcast(zalbeRexAction.Delete, ID)
+        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
         MR.Result = IMethodResult.MethodResultStatus.Successful
       Else
         MR.Result = IMethodResult.MethodResultStatus.Failed
@@ -831,7 +831,7 @@ Public Overrides Overloads Function DeleteRecord(value As Object, broadCastEvent
     'Save the audit information
     '----------------------------
     DeleteRecordAudit()
-    If broadCastEvents Then Broadcast(zalbeRexAction.Delete, value)
+    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
   Catch ex As Exception

@@ -26,11 +26,10 @@ WHERE DespatchSundryCostId = @DespatchSundryCostId"
     End Function
 
 #Region "ICharacteristicParent implementation"
-    'Required for ICharacteristicParent
     <DisplayName("Despatch ID")>
     <DataColumnDefinitionAttribute(dbType:=System.Data.DbType.Int32, skipDataColumn:=True)>
     <PrimaryKeyField(IsPrimaryKey:=True)>
-    Public Property ParentId() As Integer Implements ICharacteristicParent.ParentId
+    Public Property ParentId() As Integer
         Get
             ' The characteristic parent is the despatch, so setting ParentId changes DespatchId.
             Return DespatchId

@@ -281,7 +281,7 @@ Public Class EdiReportingUnit
     ''' </halfempty>
     ''' <param name="value"></param>
     Public Function GetIdByCode(value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 #End Region
 
@@ -1202,7 +1202,7 @@ Public Class EdiReportingUnit
         End Set
     End Property
 
-    Public Overrides Property ID As Object
+    Public Overrides Property ID As Object Implements IFileImportObjectValidator.ID
         Get
             ' A DBNull key reads as 0, which matches the zero checks in OpenRecord and
             ' DeleteRecord.

@@ -128,7 +128,7 @@ Public Class WebPortalControlLoads
         filterObject.DeletedDate(">") = Now
         Dim dtb As DataTable
         If gridControl Then
-            filterObject(">") = 0
+            filterObject.Id(">") = 0
             dtb = (New Grade(sysArgs)).ListAsDataTable(filterObject)
         Else
             dtb = (New Grade(sysArgs)).FetchListForComboControl(filterObject)
@@ -220,7 +220,7 @@ Public Class WebPortalControlLoads
     Public Shared Function LoadOrderUnitTypeComboData(ByVal sysArgs As ISystemArguments, gridControl As Boolean) As DataTable
         Dim filterObject As New OrderUnitType.FilterArguments
         filterObject.DeletedDate(">") = Now
-        filterObject(">") = 0
+        filterObject.Id(">") = 0
         Dim dtb As DataTable
         If gridControl Then
             dtb = (New OrderUnitType(sysArgs)).ListAsDataTable(filterObject)

@@ -398,7 +398,7 @@ Public Class EmptyContainerAccount
 
 #Region " GetIdByCode Methods "
     Public Function GetIdByCode(value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 
 #End Region

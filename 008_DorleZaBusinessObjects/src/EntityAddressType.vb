@@ -1107,6 +1107,15 @@ Public Class EntityAddressType : Inherits BaseBusinessClass : Implements IFileIm
 
 #Region "Validations And Constraints"
 
+    Private Property FileImportValidator_ID As Object Implements IFileImportObjectValidator.ID
+        Get
+            Return ID
+        End Get
+        Set(value As Object)
+            ID = value
+        End Set
+    End Property
+
     ''' <summary>
     ''' Import codes are matched against the description, not the id. A missing code is reported as
     ''' "Entity Address Type is required". An open failure becomes a ValidationError such as "Error

@@ -271,7 +271,7 @@ Public Class EntityCommunicationType
     ''' The Id of this 'EntityCommunicationType'.
     ''' </summary>
     ''' <returns>Returns an 'Integer' representing the value stored in the 'EntityCommunicationTypeId' database column.</returns>
-    Public Overrides Property ID() As Object
+    Public Overrides Property ID() As Object Implements IFileImportObjectValidator.ID
         Get
             ' An unsaved or unset key reads as 0, which OpenRecord and DeleteRecord reject.
             If IsDBNull(mDataRow(FieldNames.EntityCommunicationTypeId)) = True Then

@@ -130,7 +130,7 @@ Partial Public Class EntityType
         End Get
     End Property
 
-    Public Overrides Property ID() As Object
+    Public Overrides Property ID() As Object Implements IFileImportObjectValidator.ID
 		Get
 			' An unsaved row with no id reports DefaultId, so the callers that compare against
 			' DefaultId see "not specified".

@@ -472,7 +472,7 @@ Public Class FacilityTwoIcConfiguration
 
             ' The remote provider does the whole save. No local validation, uniqueness check or
             ' stamp handling runs on this path.
-            Case rClientType.FreshPlatform, rClientType.FreshPlatformOffline
+            Case ISystemArguments.ClientTypeIndex.WebServiceClient, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
 
                 mr = New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveRecordData(Me, mr.ErrorMessage) = True Then
@@ -575,7 +575,7 @@ Public Class FacilityTwoIcConfiguration
                                        ByVal optionalArgument As Object) As IMethodResult
         Dim clientTypeAsEnum = mSysArgs.ClientType
         Select Case clientTypeAsEnum
-            Case rClientType.FreshPlatform, rClientType.FreshPlatformOffline
+            Case ISystemArguments.ClientTypeIndex.WebServiceClient, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Dim mr = New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, mr.ErrorMessage) = True Then
                     mr.Result = IMethodResult.MethodResultStatus.Success
@@ -840,7 +840,7 @@ Public Class FacilityTwoIcConfiguration
 
         Dim clientTypeAsEnum = mSysArgs.ClientType
         Select Case clientTypeAsEnum
-            Case rClientType.FreshPlatform, rClientType.FreshPlatformOffline
+            Case ISystemArguments.ClientTypeIndex.WebServiceClient, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Dim mr = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mr.ErrorMessage) = True Then
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Remove, Me.ID)
@@ -923,7 +923,7 @@ Public Class FacilityTwoIcConfiguration
 
         Dim clientTypeAsEnum = mSysArgs.ClientType
         Select Case clientTypeAsEnum
-            Case rClientType.FreshPlatform, rClientType.FreshPlatformOffline
+            Case ISystemArguments.ClientTypeIndex.WebServiceClient, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
 
                 If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, result.ErrorMessage, result.WarningMessage, ignoreWarnings) = True Then
                     result.Result = IMethodResult.MethodResultStatus.Success
@@ -1081,7 +1081,7 @@ Public Class FacilityTwoIcConfiguration
     Public Overrides Function ListAsDataTable(ByVal filterArgs As IFilterArguments) As DataTable
         Dim clientTypeAsEnum = mSysArgs.ClientType
         Select Case clientTypeAsEnum
-            Case rClientType.FreshPlatform, rClientType.FreshPlatformOffline
+            Case ISystemArguments.ClientTypeIndex.WebServiceClient, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Return mSysArgs.DalvaVanProvider.ListAsDataTable(Me, filterArgs)
             Case Else
                 Dim sql As String
@@ -1190,7 +1190,7 @@ Public Class FacilityTwoIcConfiguration
 
         Dim clientTypeAsEnum = mSysArgs.ClientType
         Select Case clientTypeAsEnum
-            Case rClientType.FreshPlatform, rClientType.FreshPlatformOffline
+            Case ISystemArguments.ClientTypeIndex.WebServiceClient, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
 
             Case Else
@@ -1208,7 +1208,7 @@ Public Class FacilityTwoIcConfiguration
     Public Overrides Function PerformGenericOperation(ByVal methodName As String, ByVal szData As String, ByRef errmsg As String) As Boolean
         Dim clientTypeAsEnum = mSysArgs.ClientType
         Select Case clientTypeAsEnum
-            Case rClientType.FreshPlatform, rClientType.FreshPlatformOffline
+            Case ISystemArguments.ClientTypeIndex.WebServiceClient, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
             Case Else
                 Select Case methodName
@@ -1224,7 +1224,7 @@ Public Class FacilityTwoIcConfiguration
 
         Dim clientTypeAsEnum = mSysArgs.ClientType
         Select Case clientTypeAsEnum
-            Case rClientType.FreshPlatform, rClientType.FreshPlatformOffline
+            Case ISystemArguments.ClientTypeIndex.WebServiceClient, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
             Case Else
                 Select Case fetchName

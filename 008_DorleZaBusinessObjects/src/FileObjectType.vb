@@ -608,7 +608,7 @@ Public Class FileObjectType
     ' *****************************************************
     Public Function GetIdByCode(value As String) As Integer
 
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
 
     End Function
 

@@ -423,7 +423,7 @@ Public Class FreightCharge
         'RECORD MUST BE UNIQUE AND NOT useING DELETED DATE
 
         If CType(value, Integer) = 0 Then
-            Return New MethodResult(method_result_error, "Unable to open record where Id has not been specified.")
+            Return New MethodResult(MethodResultStatus.[Error], "Unable to open record where Id has not been specified.")
         End If
 
         Dim FilterArgs As New FreightCharge.FilterArguments
@@ -524,7 +524,7 @@ Public Class FreightCharge
             Return New MethodResult(Errors)
 
         ElseIf Not HasChanges Then  'Check if any checked changes have occured
-            Return New MethodResult(method_result_success)
+            Return New MethodResult(MethodResultStatus.Success)
 
         Else
 
@@ -832,7 +832,7 @@ Public Class FreightCharge
         'Deletes the record.
         'Designed to be customised as needed.
 
-        If value.Equals(0) Then Return New MethodResult(method_result_error, "Unable to delete " & ClassNameAsWords & " & " & "record where " & FieldNames.Id & " has not been specified.")
+        If value.Equals(0) Then Return New MethodResult(MethodResultStatus.[Error], "Unable to delete " & ClassNameAsWords & " & " & "record where " & FieldNames.Id & " has not been specified.")
 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WebApi, ISystemArguments.ClientTypeIndex.WebService
@@ -859,7 +859,7 @@ Public Class FreightCharge
             ' deleted. It returns success with no delete, audit or broadcast, unless
             ' EnforceDelete is set.
             If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
-                Return New MethodResult(method_result_success)
+                Return New MethodResult(MethodResultStatus.Success)
             End If
 
             If Result.Result <> IMethodResult.MethodResultStatus.Success Then Return Result
@@ -891,7 +891,7 @@ Public Class FreightCharge
 
             If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete_record, value)
 
-            Result = New MethodResult(method_result_success)
+            Result = New MethodResult(MethodResultStatus.Success)
 
         Catch Ex As Exception
             ' An SqlException with this ErrorCode gets a message built by
@@ -915,7 +915,7 @@ Public Class FreightCharge
     Public Overrides Function DeleteRecordOK(value As Object, ignoreWarnings As Boolean) As IMethodResult
         'Checks to see if record can be deleted (e.g. not linked to another table)
 
-        Dim Result As New MethodResult(method_result_error)
+        Dim Result As New MethodResult(MethodResultStatus.[Error])
 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.WebApi, ISystemArguments.ClientTypeIndex.WebService
@@ -949,7 +949,7 @@ Public Class FreightCharge
         If Len(Result.ErrorMessage) > 0 Then
             Return Result
         ElseIf ignoreWarnings Then
-            Return New MethodResult(method_result_success)
+            Return New MethodResult(MethodResultStatus.Success)
         ElseIf Len(Result.WarningMessage) > 0 Then
             Return Result
         Else
@@ -976,7 +976,7 @@ Public Class FreightCharge
         Try
 
 
-            Return New MethodResult(method_result_success)
+            Return New MethodResult(MethodResultStatus.Success)
         Catch ex As Exception
             Return New MethodResult("Error deleting child records for Freight Charge", ex)
         End Try

@@ -460,7 +460,7 @@
 	End Sub
 
 	Public Function GetIdByCode(ByVal value As String) As Integer
-		Return GetIdByCode(Of Integer)(value)
+		Return MyBase.GetIdByCode(Of Integer)(value)
 	End Function
 
 	Public Overrides Function GetFieldNames() As String()
@@ -562,10 +562,10 @@
             If mbIsNew Then
                 mDataRow(FieldNames.FreightEdiExportFormatId) = CType(mDb.GetParameterValue(cmd, "ReturnId"), Integer)
             End If
-            If ConcurrencyFieldName.Length > 0 Then
+            If ConcurTimeStampFieldName.Length > 0 Then
                 ' The new timestamp must be stored before the next save. Otherwise the next
                 ' update's WHERE clause would compare against the old value and match no row.
-                mDataRow(ConcurrencyFieldName) = mDb.GetParameterValue(cmd, ConcurrencyFieldName)
+                mDataRow(ConcurTimeStampFieldName) = mDb.GetParameterValue(cmd, ConcurTimeStampFieldName)
             End If
 			SaveRecordAudit(objectState)
 
@@ -765,7 +765,7 @@
 	Public Overrides Function IsTimeStampCurrent() As Boolean
 		' With no concurrency field configured, the timestamp is always treated as current and no
 		' query runs.
-		If ConcurrencyFieldName.Length = 0 Then
+		If ConcurTimeStampFieldName.Length = 0 Then
 			Return True
 		End If
 		Dim filterArgs As New BusinessObjects.FreightEdiExportFormat.FilterArguments

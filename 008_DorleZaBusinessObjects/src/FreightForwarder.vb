@@ -352,7 +352,7 @@ Imports System.Runtime.Serialization
     End Sub
 
     Public Function GetIdByCode(ByVal value As String) As Int32 'freightforwardercode
-        Return GetIdByCode(Of Int32)(value)
+        Return MyBase.GetIdByCode(Of Int32)(value)
     End Function
 
     Public Overrides Function GetFieldNames() As String()

@@ -481,7 +481,7 @@ Public Class FreshPlatformReportConfiguration
 #End Region
 #Region "GetIdByCode Method"
     Public Function GetIdByCode(ByVal value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 #End Region
 #Region "Methods for Validation"

@@ -394,7 +394,7 @@ Public Class FreshPlatformReportFilter
                         .AddNew()
                     Else
                         Dim r As IMethodResult = .OpenRecord(Me.FreshPlatformReportConfigurationId)
-                        If r.Result <> FormResultCode.msOK Then
+                        If r.Result <> MethodResultStatus.Ok Then
                             ' The cache is cleared before throwing so the next access retries.
                             ' The With block holds its own reference, so .ClassNameAsWords
                             ' still resolves after the field is Nothing.
@@ -448,7 +448,7 @@ Public Class FreshPlatformReportFilter
                         .AddNew()
                     Else
                         Dim r As IMethodResult = .OpenRecord(Me.FreshPlatformReportFilterTypeId)
-                        If r.Result <> FormResultCode.msOK Then
+                        If r.Result <> MethodResultStatus.Ok Then
                             _freshPlatformReportFilterType = Nothing
                             Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & r.ErrorMessage)
                         End If
@@ -615,7 +615,7 @@ Public Class FreshPlatformReportFilter
 
         ' Nothing converts to 0 and is rejected here. DBNull.Value makes CInt throw instead.
         If CInt(value) = 0 Then
-            Return New MethodResult(FormResultCode.msError, "Unable to open record where Id has not been specified.")
+            Return New MethodResult(MethodResultStatus.[Error], "Unable to open record where Id has not been specified.")
         End If
 
         Dim filterArgs As New FilterArguments
@@ -686,9 +686,9 @@ Public Class FreshPlatformReportFilter
                 Dim r As New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveRecordData(Me, r.ErrorMessage) Then
                     If broadCastEvents Then Broadcast(softAction, Me.ID)
-                    r.Result = FormResultCode.msOK
+                    r.Result = MethodResultStatus.Ok
                 Else
-                    r.Result = FormResultCode.msReadError
+                    r.Result = MethodResultStatus.ReadError
                 End If
                 Return r
 
@@ -704,7 +704,7 @@ Public Class FreshPlatformReportFilter
                 If lErrors.Count > 0 Then
                     Return New MethodResult(lErrors)
                 ElseIf Not HasChanges Then
-                    Return New MethodResult(FormResultCode.msOK)
+                    Return New MethodResult(MethodResultStatus.Ok)
                 End If
 
                 Try
@@ -717,7 +717,7 @@ Public Class FreshPlatformReportFilter
                     ' msNoAction is returned instead of an error.
                     If ExecuteNonQuery(mSysArgs, mDbTransaction, myDbCommand) = 0 Then
                         ReOpenRequired = True
-                        Return New MethodResult(FormResultCode.msNoAction)
+                        Return New MethodResult(MethodResultStatus.NoAction)
                     End If
 
                     If mbIsNew Then
@@ -746,7 +746,7 @@ Public Class FreshPlatformReportFilter
                     ' the next save build an UPDATE.
                     OldId = ID
                     mbIsNew = False
-                    errMsg.Result = FormResultCode.msOK
+                    errMsg.Result = MethodResultStatus.Ok
 
                 Catch ex As Exception
                     ' Any exception, including one from building the command or reading
@@ -771,9 +771,9 @@ Public Class FreshPlatformReportFilter
             Case CType(ISystemArguments.ClientTypeIndex.WindowsService, ISystemArguments.ClientTypeIndex), ISystemArguments.ClientTypeIndex.WindowsServiceJustWCF
                 Dim r As New MethodResult
                 If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, r.ErrorMessage) Then
-                    r.Result = FormResultCode.msOK
+                    r.Result = MethodResultStatus.Ok
                 Else
-                    r.Result = FormResultCode.msReadError
+                    r.Result = MethodResultStatus.ReadError
                 End If
                 Return r
 
@@ -818,7 +818,7 @@ Public Class FreshPlatformReportFilter
                             ' Events are off for each row. The first failure returns at once,
                             ' and rows already saved in this call stay saved.
                             Dim r As IMethodResult = Me.SaveRecord(False)
-                            If r.Result <> FormResultCode.msOK Then Return r
+                            If r.Result <> MethodResultStatus.Ok Then Return r
                         End If
                     Next
 
@@ -844,14 +844,14 @@ Public Class FreshPlatformReportFilter
                             ' run enforced too.
                             EnforceDelete = True
                             Dim r As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
-                            If r.Result <> FormResultCode.msOK Then Return r
+                            If r.Result <> MethodResultStatus.Ok Then Return r
                         End If
                     Next
 
                 End With
 
                 ' Two empty arrays also return OK. A Nothing array throws on .Length.
-                Return New MethodResult(FormResultCode.msOK)
+                Return New MethodResult(MethodResultStatus.Ok)
 
         End Select
 
@@ -1033,7 +1033,7 @@ Public Class FreshPlatformReportFilter
 
         ' Equals compares type as well as value. A boxed Integer 0 is stopped here, but a Long
         ' 0 or the string "0" gets past it. Nothing throws NullReferenceException.
-        If value.Equals(0) Then Return New MethodResult(FormResultCode.msError, "Unable to delete " & Me.ClassNameAsWords & " & record where " & FieldNames.FreshPlatformReportFilterId & " has not been specified.")
+        If value.Equals(0) Then Return New MethodResult(MethodResultStatus.[Error], "Unable to delete " & Me.ClassNameAsWords & " & record where " & FieldNames.FreshPlatformReportFilterId & " has not been specified.")
 
         ' Service clients hand the delete to DalvaVanProvider and pass EnforceDelete with it.
         Select Case mSysArgs.ClientType
@@ -1041,9 +1041,9 @@ Public Class FreshPlatformReportFilter
                 Dim r As New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, r.ErrorMessage) Then
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.EventActionDelete, Me.ID)
-                    r.Result = FormResultCode.msOK
+                    r.Result = MethodResultStatus.Ok
                 Else
-                    r.Result = FormResultCode.msReadError
+                    r.Result = MethodResultStatus.ReadError
                 End If
                 Return r
 
@@ -1056,19 +1056,19 @@ Public Class FreshPlatformReportFilter
                     ' When the opened DeletedDate is earlier than the server date and
                     ' EnforceDelete is off, the call returns OK and nothing is deleted.
                     If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
-                        Return New MethodResult(FormResultCode.msOK)
-                    ElseIf r.Result <> FormResultCode.msOK Then
+                        Return New MethodResult(MethodResultStatus.Ok)
+                    ElseIf r.Result <> MethodResultStatus.Ok Then
                         Return r
                     End If
 
                     ' DeleteRecordOK is always called with True here, so warnings never stop
                     ' this path, whatever ignoreWarnings says.
                     r = DeleteRecordOK(value, True)
-                    If r.Result <> FormResultCode.msOK Then Return r
+                    If r.Result <> MethodResultStatus.Ok Then Return r
 
                     ' Children are handled before the row's own delete command runs.
                     r = DeleteChildren(CInt(value), broadCastEvents, ignoreWarnings)
-                    If r.Result <> FormResultCode.msOK Then Return r
+                    If r.Result <> MethodResultStatus.Ok Then Return r
 
                     Dim filterArgs As New FilterArguments
                     filterArgs.ClearFilterParameters()
@@ -1085,7 +1085,7 @@ Public Class FreshPlatformReportFilter
                     ' The broadcast uses the value passed in, not Me.ID.
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.EventActionDelete, value)
 
-                    Return New MethodResult(FormResultCode.msOK)
+                    Return New MethodResult(MethodResultStatus.Ok)
 
                 Catch ex As Exception
                     ' A SqlException with this ErrorCode gets its message from
@@ -1107,14 +1107,14 @@ Public Class FreshPlatformReportFilter
     ''' </summary>
     Public Overrides Function DeleteRecordOK(value As Object, ignoreWarnings As Boolean) As IMethodResult
 
-        Dim r As New MethodResult(FormResultCode.msError)
+        Dim r As New MethodResult(MethodResultStatus.[Error])
 
         Select Case mSysArgs.ClientType
             Case CType(ISystemArguments.ClientTypeIndex.WindowsService, ISystemArguments.ClientTypeIndex), ISystemArguments.ClientTypeIndex.WindowsServiceJustWCF
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, r.ErrorMessage, r.WarningMessage, ignoreWarnings) Then
-                    r.Result = FormResultCode.msOK
+                    r.Result = MethodResultStatus.Ok
                 Else
-                    r.Result = FormResultCode.msError
+                    r.Result = MethodResultStatus.[Error]
                 End If
                 Return r
 
@@ -1123,11 +1123,11 @@ Public Class FreshPlatformReportFilter
                 If Len(r.ErrorMessage) > 0 Then
                     Return r
                 ElseIf ignoreWarnings Then
-                    Return New MethodResult(FormResultCode.msOK)
+                    Return New MethodResult(MethodResultStatus.Ok)
                 ElseIf Len(r.WarningMessage) > 0 Then
                     Return r
                 Else
-                    r.Result = FormResultCode.msOK
+                    r.Result = MethodResultStatus.Ok
                     Return r
                 End If
         End Select
@@ -1162,7 +1162,7 @@ Public Class FreshPlatformReportFilter
 
         Try
 
-            Return New MethodResult(FormResultCode.msOK)
+            Return New MethodResult(MethodResultStatus.Ok)
 
         Catch ex As Exception
             Return New MethodResult("Error deleting child records for " & FreshPlatformReportFilter.ClassNameToText, ex)
@@ -1214,7 +1214,7 @@ Public Class FreshPlatformReportFilter
             Dim o As New FreshPlatformReportFilter(mSysArgs, mDbTransaction)
             Dim r As IMethodResult = o.OpenRecord(value)
             ' Failures throw InvalidOperationException instead of returning a result.
-            If r.Result <> FormResultCode.msOK Then Throw New InvalidOperationException(r.ErrorMessage)
+            If r.Result <> MethodResultStatus.Ok Then Throw New InvalidOperationException(r.ErrorMessage)
             ' The time is taken before DeletedDate is cleared. Example: a row deleted at 10:30
             ' passes 10:29 to ReActivateChildRecords.
             Dim originalDeletedDate As Date = o.DeletedDate.AddMinutes(-1)
@@ -1222,7 +1222,7 @@ Public Class FreshPlatformReportFilter
             ' SaveRecord runs the full validation, so duplicate or timestamp errors end the
             ' reactivation with the exception below.
             r = o.SaveRecord()
-            If r.Result <> FormResultCode.msOK Then Throw New InvalidOperationException(r.ErrorMessage)
+            If r.Result <> MethodResultStatus.Ok Then Throw New InvalidOperationException(r.ErrorMessage)
 
             ReActivateChildRecords(value, originalDeletedDate)
 

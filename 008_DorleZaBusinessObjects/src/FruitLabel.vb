@@ -186,7 +186,7 @@ Public Class FruitLabel
 
     Public Const ClassNameToText As String = "Fruit Label"
 
-    Public ReadOnly Property DisplayClassName As String
+    Public ReadOnly Property DisplayClassName As String Implements ICharacteristicType.DisplayClassName
         Get
             Return ClassNameToText
         End Get
@@ -215,12 +215,12 @@ Public Class FruitLabel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property FindMember As String
+    Public Overrides ReadOnly Property FindMember As String Implements ICharacteristicType.FindMember
         Get
             Return FieldNames.FruitLabelCode
         End Get
     End Property
-    Public Overrides ReadOnly Property PrimaryKeyFieldName As String
+    Public Overrides ReadOnly Property PrimaryKeyFieldName As String Implements ICharacteristicType.PrimaryKeyId
         Get
             Return FieldNames.FruitLabelId
         End Get
@@ -243,7 +243,7 @@ Public Class FruitLabel
         End Get
     End Property
 
-    Public Overrides ReadOnly Property TableName As String
+    Public Overrides ReadOnly Property TableName As String Implements ICharacteristicType.TableName
         Get
             Return TABLE_NAME
         End Get
@@ -285,7 +285,7 @@ Public Class FruitLabel
     <Torvovia.Interfaces.RadPropertyKey(TABLE_NAME, FieldNames.FruitLabelDescription)>
     <System.ComponentModel.DataAnnotations.StringLength(50)>
     <System.ComponentModel.DataAnnotations.Required(ErrorMessage:="Description is required")>
-    Public Property DescriptionField As String
+    Public Property DescriptionField As String Implements ICharacteristicType.DescriptionField
         Get
             Return mDataRow(DISPLAY_FIELDNAME)
         End Get
@@ -470,7 +470,7 @@ Public Class FruitLabel
         Return FieldNames.ToArray
     End Function
 
-    Public Overloads Overrides Function OpenRecord(ByVal value As Object) As Torvovia.Interfaces.IMethodResult
+    Public Overloads Overrides Function OpenRecord(ByVal value As Object) As Torvovia.Interfaces.IMethodResult Implements ICharacteristicType.OpenRecord
         ' CInt of Nothing is 0, so a missing value is rejected here as well.
         If CInt(value) = 0 Then Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.INVALID_OBJECT,
        "Unable to open record where Id has not been specified.")
@@ -1123,7 +1123,7 @@ Public Class FruitLabel
 
     End Function
 
-    Public Overrides Function FetchListForComboControl() As System.Data.DataTable
+    Public Overrides Function FetchListForComboControl() As System.Data.DataTable Implements ICharacteristicType.FetchListForComboControl
         Return FetchListForComboControl(New FruitLabel.FilterArguments)
     End Function
     Public Overrides Function FetchListForComboControl(ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As System.Data.DataTable
@@ -1350,7 +1350,7 @@ Public Class FruitLabel
         End Set
     End Property
 
-    Public Overrides Property ID As Object
+    Public Overrides Property ID As Object Implements IFileImportObjectValidator.ID
         Get
             ' A DBNull key reads as 0, the value the rest of the class treats as not yet saved.
             If IsDBNull(mDataRow.Item(FieldNames.FruitLabelId)) Then

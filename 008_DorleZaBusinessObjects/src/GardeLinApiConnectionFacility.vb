@@ -353,7 +353,7 @@ Public Class GardeLinApiConnectionFacility : Inherits Torvovia.Core.BaseBusiness
   End Sub
 
   Public Function GetIdByCode(ByVal value As String) As Integer
-    Return GetIdByCode(Of Integer)(value)
+    Return MyBase.GetIdByCode(Of Integer)(value)
   End Function
 
   Public Overrides Function GetFieldNames() As String()

@@ -480,6 +480,12 @@ Public Class GardeLinApiConnectionInwardReceiptCharacteristic
         End Get
     End Property
 
+    Public ReadOnly Property CharacteristicPriorityValue As Integer Implements ICharacteristicValue.CharacteristicPriorityValue
+        Get
+            Return CharacteristicType.PriorityValue
+        End Get
+    End Property
+
     Public Property CharacteristicTypeId As Integer Implements ICharacteristicValue.CharacteristicTypeId
         Get
             Return CInt(Me.mDataRow("CharacteristicTypeId"))
@@ -540,7 +546,7 @@ Public Class GardeLinApiConnectionInwardReceiptCharacteristic
         End Set
     End Property
 
-    Public Property DeletedDate As DateTime Implements ICharacteristicValue.DeletedDate
+    Public Property DeletedDate As DateTime
         Get
             Return CDate(Me.mDataRow(FieldNames.DeletedDate))
         End Get
@@ -554,7 +560,7 @@ Public Class GardeLinApiConnectionInwardReceiptCharacteristic
     End Property
 
     'Read only - the server sets this via a default when the record is added.
-    Public ReadOnly Property CreatedDateTime As DateTime Implements ICharacteristicValue.CreatedDateTime
+    Public ReadOnly Property CreatedDateTime As DateTime
         Get
             ' A row that has not yet been stored or loaded can have DBNull here. It reads as
             ' Nothing.

@@ -345,7 +345,7 @@ Public Class GardeLinApiConnectionPackSummaryCharacteristic
     End Sub
 
     Public Function GetIdByCode(ByVal value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 
     ''' <summary>
@@ -1425,7 +1425,7 @@ Public Class GardeLinApiConnectionPackSummaryCharacteristic
     '''<summary>
     '''[optional]
     '''</summary>
-    Public Property CharacteristicTypeId() As Integer
+    Public Property CharacteristicTypeId() As Integer Implements ICharacteristicValue.CharacteristicTypeId
         Get
             Return CInt(mDataRow("CharacteristicTypeId"))
         End Get

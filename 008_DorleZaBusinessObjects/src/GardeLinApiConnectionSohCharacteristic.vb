@@ -264,6 +264,12 @@ Public Class GardeLinApiConnectionSohCharacteristic
         End Get
     End Property
 
+    Public ReadOnly Property CharacteristicPriorityValue As Integer Implements ICharacteristicValue.CharacteristicPriorityValue
+        Get
+            Return CharacteristicType.PriorityValue
+        End Get
+    End Property
+
 #Region " Class Constants "
 
     ''' <summary>
@@ -1624,7 +1630,7 @@ Public Class GardeLinApiConnectionSohCharacteristic
         End Set
     End Property
 
-    Public Property CharacteristicTypeId As Integer
+    Public Property CharacteristicTypeId As Integer Implements ICharacteristicValue.CharacteristicTypeId
         Get
             Return CInt(mDataRow("CharacteristicTypeId"))
         End Get
@@ -1870,6 +1876,12 @@ Public Class GardeLinApiConnectionSohCharacteristic
 #Region " FilterArguments "
     Public Class FilterArguments
         Inherits BaseFilterArguments
+        ''' <summary>
+        ''' These arguments as IFilterArguments, for a With block that passes its own object on.
+        ''' </summary>
+        Public Function ToIFilterArguments() As IFilterArguments
+            Return Me
+        End Function
         Public Sub New()
             MyBase.New()
             ' Every instance starts with the base class's default DeletedDate parameter, so each

@@ -298,7 +298,7 @@ Public Class Grade
     ''' </summary>
     Public Property ValidateTag As Boolean = True
 
-    Public ReadOnly Property DisplayClassName() As String
+    Public ReadOnly Property DisplayClassName() As String Implements ICharacteristicType.DisplayClassName
         Get
             Return ClassNameToText
         End Get
@@ -352,7 +352,7 @@ Public Class Grade
     ''' DBNull reads as 0, so an unsaved record reports ID 0. Writing Nothing or DBNull stores
     ''' DBNull.
     ''' </summary>
-    Public Overrides Property ID() As Object
+    Public Overrides Property ID() As Object Implements IFileImportObjectValidator.ID
         Get
             If IsDBNull(mDataRow("GradeId")) Then Return 0
             Return mDataRow("GradeId")
@@ -698,14 +698,14 @@ Public Class Grade
     End Sub
 
     Function GetIdByCode(ByVal value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 
     Public Overrides Function GetFieldNames() As String()
         Return FieldNames.ToArray()
     End Function
 
-    Public Overrides Function OpenRecord(ByVal value As Object) As Torvovia.Interfaces.IMethodResult
+    Public Overrides Function OpenRecord(ByVal value As Object) As Torvovia.Interfaces.IMethodResult Implements ICharacteristicType.OpenRecord
 
         ' Nothing converts to 0 and gets the UnableToOpenRecord result; DBNull cannot be
         ' converted and throws.
@@ -2003,19 +2003,19 @@ Public Class Grade
     ''' <summary>
     ''' Find lookups go by the ALRATRA code, not by GradeCode.
     ''' </summary>
-    Public Overrides ReadOnly Property FindMember() As String
+    Public Overrides ReadOnly Property FindMember() As String Implements ICharacteristicType.FindMember
         Get
             Return FieldNames.AlratraCode
         End Get
     End Property
 
-    Public Overrides ReadOnly Property PrimaryKeyFieldName() As String
+    Public Overrides ReadOnly Property PrimaryKeyFieldName() As String Implements ICharacteristicType.PrimaryKeyId
         Get
             Return "GradeId"
         End Get
     End Property
 
-    Public Overrides ReadOnly Property TableName() As String
+    Public Overrides ReadOnly Property TableName() As String Implements ICharacteristicType.TableName
         Get
             Return TABLE_NAME
         End Get
@@ -2025,7 +2025,7 @@ Public Class Grade
     <RadPropertyKey(TABLE_NAME, "GradeDescription")>
     <StringLength(50)>
     <Required(ErrorMessage:="Description is required")>
-    Public Property DescriptionField() As String Implements ICharacteristicType.Description
+    Public Property DescriptionField() As String Implements ICharacteristicType.DescriptionField
         Get
             Return CType(mDataRow(DISPLAY_FIELDNAME), String)
         End Get
@@ -2034,7 +2034,7 @@ Public Class Grade
         End Set
     End Property
 
-    Public Overrides Function FetchListForComboControl() As DataTable
+    Public Overrides Function FetchListForComboControl() As DataTable Implements ICharacteristicType.FetchListForComboControl
         Return FetchListForComboControl(New FilterArguments)
     End Function
 

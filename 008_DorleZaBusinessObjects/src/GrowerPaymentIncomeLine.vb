@@ -420,7 +420,7 @@ Public Class GrowerPaymentIncomeLine
     End Sub ' InitDataRow 
 
     Public Function GetIdByCode(ByVal value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 
     Public Overrides Function GetFieldNames() As String()

@@ -70,9 +70,9 @@ Public Class GrowerSummaryLabelDefinition
         labelData.Add(Tags.COMMENT01, lcComment01)
 
         Select Case args.PrinterType
-            Case Torvovia.Interfaces.Enumerators.PrinterType.PrinterTypeIndex.TcpIp
+            Case PrinterType.PrinterTypeIndex.TcpIp
                 growerLabel.LabelDefinition = labelTemplate.TemplateLayout
-            Case Torvovia.Interfaces.Enumerators.PrinterType.PrinterTypeIndex.EvdaNia
+            Case PrinterType.PrinterTypeIndex.EvdaNia
                 growerLabel.LabelDefinition = labelTemplate.EvdaniaLabelId
             Case Else
                 Throw New Exception("Printer type not supported")
@@ -114,12 +114,12 @@ Public Class GrowerSummaryLabelDefinition
                 End If
 
                 If growerData.Length > 0 Then growerData.Append(GROWER_DATA_SEPARATOR)
-                If (args.PrinterType = Torvovia.Interfaces.Enumerators.PrinterType.PrinterTypeIndex.EvdaNia) Then
+                If (args.PrinterType = PrinterType.PrinterTypeIndex.EvdaNia) Then
                     growerData.Append(String.Format("G{0}=", count.ToString.PadLeft(2, "0")))
                 End If
 
                 producerFarmWithAreaCode = dr("ProducerCode").ToString
-                If (args.PrinterType <> Torvovia.Interfaces.Enumerators.PrinterType.PrinterTypeIndex.EvdaNia) Then
+                If (args.PrinterType <> PrinterType.PrinterTypeIndex.EvdaNia) Then
                     growerData.Append(producerFarmWithAreaCode)
                     growerData.Append(GROWER_DATA_FIELD_SEPARATOR)
                 Else
@@ -127,7 +127,7 @@ Public Class GrowerSummaryLabelDefinition
                 End If
 
                 productionRunCodeWithBatch = dr("ProductionRunCodeWithBatch").ToString
-                If (args.PrinterType <> Torvovia.Interfaces.Enumerators.PrinterType.PrinterTypeIndex.EvdaNia) Then
+                If (args.PrinterType <> PrinterType.PrinterTypeIndex.EvdaNia) Then
                     growerData.Append(productionRunCodeWithBatch)
                     growerData.Append(GROWER_DATA_FIELD_SEPARATOR)
                 Else
@@ -136,7 +136,7 @@ Public Class GrowerSummaryLabelDefinition
 
                 ' A PackCount of DBNull or a non-numeric value throws here.
                 Dim cases As Integer = CType(dr("PackCount"), Integer)
-                If (args.PrinterType <> Torvovia.Interfaces.Enumerators.PrinterType.PrinterTypeIndex.EvdaNia) Then
+                If (args.PrinterType <> PrinterType.PrinterTypeIndex.EvdaNia) Then
                     growerData.Append(cases)
                 Else
                     growerData.Append(cases.ToString.PadLeft(3))

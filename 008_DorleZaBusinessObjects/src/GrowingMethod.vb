@@ -166,7 +166,7 @@ Public Class GrowingMethod
         End Select
     End Function
 
-    Public Overloads ReadOnly Property DisplayClassName As String
+    Public Overloads ReadOnly Property DisplayClassName As String Implements ICharacteristicType.DisplayClassName
         Get
             Return ClassNameToText
         End Get
@@ -191,12 +191,12 @@ Public Class GrowingMethod
             Return s.ToString
         End Get
     End Property
-    Public Overrides ReadOnly Property FindMember As String
+    Public Overrides ReadOnly Property FindMember As String Implements ICharacteristicType.FindMember
         Get
             Return "Code"
         End Get
     End Property
-    Public Overrides ReadOnly Property PrimaryKeyFieldName() As String
+    Public Overrides ReadOnly Property PrimaryKeyFieldName() As String Implements ICharacteristicType.PrimaryKeyId
         Get
             Return "GrowingMethodId"
         End Get
@@ -211,7 +211,7 @@ Public Class GrowingMethod
             Return DISPLAY_FIELDNAME
         End Get
     End Property
-    Public Overloads Overrides ReadOnly Property TableName As String
+    Public Overloads Overrides ReadOnly Property TableName As String Implements ICharacteristicType.TableName
         Get
             Return TABLE_NAME
         End Get
@@ -225,7 +225,7 @@ Public Class GrowingMethod
     ''' DBNull reads as 0, and 0 means the record is not yet saved. OpenRecord refuses 0, and the
     ''' RecordData setter marks the record as new when the key is 0.
     ''' </summary>
-    Public Overloads Overrides Property ID() As Object
+    Public Overloads Overrides Property ID() As Object Implements IFileImportObjectValidator.ID
         Get
             If IsDBNull(mDataRow(FieldNames.Id)) Then
                 Return 0
@@ -248,7 +248,7 @@ Public Class GrowingMethod
     ''' </summary>
     <DisplayName("Code"), StringLength(50)>
     <Required(ErrorMessage:="Code is required")>
-    Public Property DescriptionField As String
+    Public Property DescriptionField As String Implements ICharacteristicType.DescriptionField
         Get
             Return mDataRow(FieldNames.Code)
         End Get
@@ -392,7 +392,7 @@ Public Class GrowingMethod
     ''' cleared filter lets soft-deleted records open, and DeleteRecord and ReActivateRecord rely on
     ''' that.
     ''' </summary>
-    Public Overrides Function OpenRecord(value As Object) As IMethodResult
+    Public Overrides Function OpenRecord(value As Object) As IMethodResult Implements ICharacteristicType.OpenRecord
         If CInt(value) = 0 Then Return New MethodResult(IMethodResult.MethodResultStatus.Failed, "Unable to open record where Id has not been specified.")
 
         Dim args = New FilterArguments
@@ -887,7 +887,7 @@ Public Class GrowingMethod
         Return dataTable
     End Function
 
-    Public Overrides Function FetchListForComboControl() As DataTable
+    Public Overrides Function FetchListForComboControl() As DataTable Implements ICharacteristicType.FetchListForComboControl
         Return FetchListForComboControl(New GrowingMethod.FilterArguments())
     End Function
     ''' <summary>

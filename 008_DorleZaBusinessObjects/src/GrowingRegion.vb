@@ -125,7 +125,7 @@ Imports System.Data.SqlClient
 #Region " Properties "
 
 
-        Public Overrides Property ID() As Object
+        Public Overrides Property ID() As Object Implements IFileImportObjectValidator.ID
             Get
                 ' DBNull reads as 0, the same value that marks a record as new and that OpenRecord
                 ' refuses.

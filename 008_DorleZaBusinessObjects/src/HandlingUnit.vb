@@ -532,7 +532,7 @@ Public Class HandlingUnit
     ''' Nothing converts to 0 and is refused without a query. DBNull or non-numeric text throws
     ''' from CInt.
     ''' </summary>
-    Public Overrides Function OpenRecord(value As Object) As IMethodResult
+    Public Overrides Function OpenRecord(value As Object) As IMethodResult Implements ICharacteristicType.OpenRecord
         If CInt(value) = 0 Then Return New MethodResult(IMethodResult.MethodResultStatus.Failed, "Unable to open record where Id has not been specified.")
 
         Dim _filterArgs As New FilterArguments
@@ -1681,19 +1681,19 @@ Public Class HandlingUnit
 
 #Region "Code Generator Methods"
 
-    Public Overrides ReadOnly Property FindMember() As String
+    Public Overrides ReadOnly Property FindMember() As String Implements ICharacteristicType.FindMember
         Get
             Return FieldNames.HandlingUnitCode
         End Get
     End Property
 
-    Public Overrides ReadOnly Property PrimaryKeyFieldName() As String
+    Public Overrides ReadOnly Property PrimaryKeyFieldName() As String Implements ICharacteristicType.PrimaryKeyId
         Get
             Return FieldNames.HandlingUnitId
         End Get
     End Property
 
-    Public Overrides ReadOnly Property TableName() As String
+    Public Overrides ReadOnly Property TableName() As String Implements ICharacteristicType.TableName
         Get
             Return TABLE_NAME
         End Get
@@ -1705,7 +1705,7 @@ Public Class HandlingUnit
     <RadPropertyKey(TABLE_NAME, FieldNames.HandlingUnitDescription)>
     <StringLength(50)>
     <Required(ErrorMessage:="Description is required")>
-    Public Property DescriptionField() As String
+    Public Property DescriptionField() As String Implements ICharacteristicType.DescriptionField
         Get
             Return mDataRow(DISPLAY_FIELDNAME)
         End Get
@@ -1714,14 +1714,14 @@ Public Class HandlingUnit
         End Set
     End Property
 
-    Public Overrides Function FetchListForComboControl() As System.Data.DataTable
+    Public Overrides Function FetchListForComboControl() As System.Data.DataTable Implements ICharacteristicType.FetchListForComboControl
         Return FetchListForComboControl(New FilterArguments())
     End Function
 
     ''' <summary>
     ''' References to Object Id will automatically map to the primary key.
     ''' </summary>
-    Public Overrides Property ID As Object
+    Public Overrides Property ID As Object Implements IFileImportObjectValidator.ID
         Get
             If IsDBNull(mDataRow(FieldNames.HandlingUnitId)) Then Return 0
             Return mDataRow(FieldNames.HandlingUnitId)

@@ -19,6 +19,11 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 <DataContract()> Public Class HardwarePeripheral
     Inherits BaseBusinessClass
 
+    ''' <summary>
+    ''' The key of a record not yet saved.
+    ''' </summary>
+    Private Const NEW_RECORD As Integer = 0
+
     Public Const DISPLAY_FIELDNAME = "HardwarePeripheralDescription"
     Public Const ClassNameToText As String = "Hardware Peripheral"
     Public Const TABLE_NAME As String = "[dbo].[HardwarePeripheral]"

@@ -326,7 +326,7 @@ Public Class InstoreProductPackedSummary
     End Sub
 
     Public Function GetIdByCode(value As String) As Integer
-        Return GetIdByCode(Of Int32)(value)
+        Return MyBase.GetIdByCode(Of Int32)(value)
     End Function
     Public Overrides Function GetFieldNames() As String()
         Return FieldNames.ToArray

@@ -327,7 +327,7 @@ Partial Public Class InvoiceNumberFormat
 #Region "Code Enquiry Functions"
 
     Public Function GetIdByCode(ByVal value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 
 #End Region

@@ -18,7 +18,7 @@ Partial Public Class InwardsReceipt
     ''' </summary>
     Public Function ListReceiptedPallets(ByVal receiptId As Integer) As DataTable
         Dim arguments As FilterArguments = New FilterArguments()
-        arguments("="c) = receiptId
+        arguments.Id("="c) = receiptId
         Dim returnSql As String = "SELECT dbo.InwardsReceipt.InwardsReceiptId, dbo.InwardsReceipt.InwardsReceiptNumber, dbo.Pallet.PalletNumber, " &
                                     "dbo.Product.ProductDescription, " &
                                     "   dbo.PalletType.PalletTypeDescription, " &

@@ -607,7 +607,7 @@ Partial Public Class InwardsReceipt
                ' and audit are already written.
                If Registry.AppReg(mSysArgs).UseInwardsReceiptStatus Then
                   If changedFields.Contains("InwardsReceiptStatusId") Then
-                     If Me.InwardsReceiptStatusId = Core.InwardsReceiptStatusId.Received Then
+                     If Me.InwardsReceiptStatusId = InwardsReceiptStatus.InwardsReceiptStatusIndex.Received Then
                         SetInwardsReceiptAsRecieved(Convert.ToInt32(ID))
                      End If
                   End If

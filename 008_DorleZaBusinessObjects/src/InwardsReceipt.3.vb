@@ -168,7 +168,7 @@ Partial Public Class InwardsReceipt
       .InwardsReceiptNumber("=") = Me.InwardsReceiptNumber
       ' This record is excluded by its own ID, so saving it again with an unchanged number does
       ' not count itself as a duplicate.
-      objFilter("<>") = Me.ID
+      objFilter.Id("<>") = Me.ID
 
       If Me.RecordCount(objFilter) > 0 Then
         errors.Add(New ValidateRecordResult(InwardsReceipt.DISPLAY_FIELDNAME, "A record with this Number already exists.  Note: Check for any deleted record(s) which may conflict and reactivate if necessary."))
@@ -188,7 +188,7 @@ Partial Public Class InwardsReceipt
     With objFilter
       .ClearFilterParameters()
       ' Uses OldId to match the WHERE of the update command.
-      objFilter("=") = Me.OldId
+      objFilter.Id("=") = Me.OldId
       .ConcurTimeStamp("=") = Me.ConcurTimeStamp
     End With
     Return IsTimeStampCurrent(objFilter)
@@ -239,7 +239,7 @@ Partial Public Class InwardsReceipt
                 Dim objFilter As New InwardsReceipt.FilterArguments
                 With objFilter
                   .ClearFilterParameters()
-                  objFilter("=") = value
+                  objFilter.Id("=") = value
                 End With
                 ' Runs on mDbTransaction, the same transaction the child objects were given in
                 ' DeleteChildren.

@@ -70,7 +70,7 @@ Facility ON InwardsReceipt.DestinationFacilityId = Facility.FacilityId"
   Public Function PopulateExternalLoadNumber(receiptId As Integer, Optional trans As DbTransaction = Nothing) As String
     Try
       Dim args As New vw_InwardsReceiptExternalLoadNumber.FilterArguments
-      args("=") = receiptId
+      args.Id("=") = receiptId
       Dim extLoadNums As DataTable = New vw_InwardsReceiptExternalLoadNumber(mSysArgs, trans).ListAsDataTable(args)
       Dim extLoadNum As String = String.Empty
       ' No row for the receipt leaves the result as String.Empty.
@@ -116,7 +116,7 @@ Facility ON InwardsReceipt.DestinationFacilityId = Facility.FacilityId"
       filter.ExternalLoadNumber = extLoadNum
       filter.InwardsReceiptTypeId = Me.InwardsReceiptTypeId
       ' Excludes this receipt's own row so a number it already holds does not count as taken.
-      filter("<>") = CInt(Me.ID)
+      filter.Id("<>") = CInt(Me.ID)
       ' Keeps stepping the last four digits ("0001", "0002", ...) until no other receipt of the
       ' same type uses the number.
       If RecordCount(filter) > 0 Then
@@ -267,7 +267,7 @@ Facility ON InwardsReceipt.DestinationFacilityId = Facility.FacilityId"
   Public Function FetchListForComboControlNoNARecord(value As Date) As DataTable
     Dim args As New FilterArguments
     ' Leaves out the record with id -1.
-    args("<>") = -1
+    args.Id("<>") = -1
     ' Keeps only records whose DeletedDate is on or after the given date.
     args.DeletedDate(">=") = value
     Return FetchListForComboControl(args)

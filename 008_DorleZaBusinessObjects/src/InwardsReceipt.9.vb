@@ -447,7 +447,7 @@ Partial Public Class InwardsReceipt
     Public Function ListInstorePallets(receiptId As Integer) As DataTable
 
         Dim args As New InwardsReceipt.FilterArguments()
-        args("=") = receiptId
+        args.Id("=") = receiptId
 
         ' Only in-store pallets whose produce requires inwards weights are listed.
         Dim parameter As New Torvovia.Core.FilterParameter("[dbo].[Pallet]", "PalletStatusId", DbType.Int32, PalletStatusType.Instore, "=")

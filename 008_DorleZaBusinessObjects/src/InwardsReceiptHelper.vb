@@ -35,7 +35,7 @@ Public Class InwardsReceiptHelper
 			Dim errMsg As String = String.Empty
 			Dim receipt As New InwardsReceipt(mSysArgs, trans)
 			Dim receiptFilter As New InwardsReceipt.FilterArguments()
-			receiptFilter("=") = receiptId
+			receiptFilter.Id("=") = receiptId
 			receipt.OpenRecordWithProperties(receiptFilter, {"ReceiptedDate", "InwardsReceiptTypeId", "SourceFacilityId", "DestinationFacilityId", "SupplierId"})
 
 			Dim pallet As New Pallet(mSysArgs, trans)
@@ -122,7 +122,7 @@ Public Class InwardsReceiptHelper
 			Dim errMsg As String = String.Empty
 			Dim inReceipt As New InwardsReceipt(mSysArgs, trans)
 			Dim receiptFilter As New InwardsReceipt.FilterArguments()
-			receiptFilter("=") = receiptId
+			receiptFilter.Id("=") = receiptId
 			inReceipt.OpenRecordWithProperties(receiptFilter, {"ReceiptedDate", "InwardsReceiptTypeId", "SourceFacilityId", "DestinationFacilityId", "SupplierId"})
 
 			Dim isPickRateIncluded As Boolean = inReceipt.Supplier.RequiresPickRate

@@ -83,7 +83,7 @@ Public Class InwardsReceiptPack
         Return MyBase.GetPropertyValue(propertyName, defaultValue)
     End Function
 
-    Public ReadOnly Property BroadcastClass As Boolean
+    Public ReadOnly Property BroadcastClass As Boolean Implements IBulkTransactionClass.BroadcastClass
         Get
             Return False
         End Get
@@ -101,7 +101,7 @@ Public Class InwardsReceiptPack
     ''' <summary>
     ''' These two columns are the ones LIST_SQL_BULK_INSERT selects alongside the id.
     ''' </summary>
-    Public Function LookupFields() As System.Collections.Generic.Dictionary(Of String, DbType)
+    Public Function LookupFields() As System.Collections.Generic.Dictionary(Of String, DbType) Implements IBulkTransactionClass.LookupFields
         Dim lookups As New Generic.Dictionary(Of String, DbType)
         lookups.Add("PackId", DbType.Int32)
         lookups.Add("InwardsReceiptId", DbType.Int32)
@@ -111,7 +111,7 @@ Public Class InwardsReceiptPack
     ''' <summary>
     ''' Must provide a DataTable with a schema matching the bulk insert table and setup the columns as follows: Any auto generated Id column MUST be present first followed by the columns present in the LookupFields and the other columns for insertion.
     ''' </summary>
-    Public Function GetDataTableForBulkInsert() As System.Data.DataTable
+    Public Function GetDataTableForBulkInsert() As System.Data.DataTable Implements IBulkTransactionClass.GetDataTableForBulkInsert
         ' Clone copies the schema only, with no rows, so the column order follows mDataTableInit
         ' with InwardsReceiptPackId first. The two database-assigned columns are removed because
         ' the insert never supplies them.
@@ -1588,7 +1588,7 @@ Public Class InwardsReceiptPack
     ''' <summary>
     ''' Not supported
     ''' </summary>
-    Property LookupField As String Implements IDataObject.LookupField
+    Property LookupField As String Implements IBulkTransactionClass.LookupField
         Get
             ' This property is not supported and throws on both get and set.
             Throw New NotImplementedException()

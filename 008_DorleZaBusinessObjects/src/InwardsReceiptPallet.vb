@@ -188,7 +188,9 @@ Imports System.ComponentModel.DataAnnotations
         Return MyBase.GetPropertyValue(propertyName, defaultValue)
     End Function
 
-    Public ReadOnly Property BroadcastClass() As Boolean
+    Public Property LookupField As String Implements IBulkTransactionClass.LookupField
+
+    Public ReadOnly Property BroadcastClass() As Boolean Implements IBulkTransactionClass.BroadcastClass
         Get
             Return True
         End Get
@@ -204,14 +206,14 @@ Imports System.ComponentModel.DataAnnotations
     End Property
 
 #Region " LookupFields Property"
-    Public Function LookupFields() As Dictionary(Of String, System.Data.DbType)
+    Public Function LookupFields() As Dictionary(Of String, System.Data.DbType) Implements IBulkTransactionClass.LookupFields
         ' A new dictionary is built on each call, so callers may change it freely.
         Return New Dictionary(Of String, System.Data.DbType) From {{DISPLAY_FIELDNAME, DbType.Int32}, {"PalletId", DbType.Int32}}
     End Function
 
 #End Region
 
-    Public Function GetDataTableForBulkInsert() As DataTable
+    Public Function GetDataTableForBulkInsert() As DataTable Implements IBulkTransactionClass.GetDataTableForBulkInsert
         Dim DatTable As DataTable
         ' Clone copies the columns without any rows. What remains is InwardsReceiptPalletId,
         ' InwardsReceiptId, PalletId and DeletedDate. The two removed columns are also absent from
@@ -222,7 +224,7 @@ Imports System.ComponentModel.DataAnnotations
         Return DatTable
     End Function
 
-    Public Function BulkUpdate(updateParameters As Dictionary(Of String, Object), args As IFilterArguments) As IMethodResult
+    Public Function BulkUpdate(updateParameters As Dictionary(Of String, Object), args As IFilterArguments) As IMethodResult Implements IBulkTransactionClass.BulkUpdate
         Try
             Dim updateClause As String
             Dim strSQL As String
@@ -403,7 +405,7 @@ Imports System.ComponentModel.DataAnnotations
             .ClearFilterParameters()
             .InwardsReceiptId = value
         End With
-        retVal = GetIdByCode(Of Integer)(value)
+        retVal = MyBase.GetIdByCode(Of Integer)(value)
         Return retVal
     End Function
 

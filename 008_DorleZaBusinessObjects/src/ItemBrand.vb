@@ -191,7 +191,13 @@ Public Class ItemBrand
 
 #End Region
 
-	Public ReadOnly Property DisplayClassName As String Implements IDataObject.DisplayClassName
+	Private ReadOnly Property ICharacteristicType_FindMember() As String Implements ICharacteristicType.FindMember
+		Get
+			Return Me.FindMember
+		End Get
+	End Property
+
+	Public ReadOnly Property DisplayClassName As String Implements ICharacteristicType.DisplayClassName
 		Get
 			Return CStr(ClassNameToText)
 		End Get
@@ -228,25 +234,25 @@ Public Class ItemBrand
 		End Get
 	End Property
 
-	Public Overrides ReadOnly Property PrimaryKeyFieldName As String
+	Public Overrides ReadOnly Property PrimaryKeyFieldName As String Implements ICharacteristicType.PrimaryKeyId
 		Get
 			Return FieldNames.Id
 		End Get
 	End Property
 
-	Public Overrides ReadOnly Property ValueMember As String Implements IDataObject.ValueMember
+	Public Overrides ReadOnly Property ValueMember As String
 		Get
 			Return FieldNames.Id
 		End Get
 	End Property
 
-	Public Overrides ReadOnly Property DisplayMember As String Implements IDataObject.DisplayMember
+	Public Overrides ReadOnly Property DisplayMember As String
 		Get
 			Return DISPLAY_FIELDNAME
 		End Get
 	End Property
 
-	Public Overrides ReadOnly Property TableName() As String
+	Public Overrides ReadOnly Property TableName() As String Implements ICharacteristicType.TableName
 		Get
 			Return TABLE_NAME
 		End Get
@@ -284,7 +290,7 @@ Public Class ItemBrand
 	<RadPropertyKey(ItemBrand.TABLE_NAME, ItemBrand.DISPLAY_FIELDNAME)>
 	<StringLength(50)>
 	<Required(ErrorMessage:="Description is required")>
-	Public Property DescriptionField() As String
+	Public Property DescriptionField() As String Implements ICharacteristicType.DescriptionField
 		Get
 			Return CStr(mDataRow(ItemBrand.DISPLAY_FIELDNAME))
 		End Get
@@ -442,7 +448,7 @@ Public Class ItemBrand
 	''' <summary>
 	''' Open the record from the database using the Primary Key value.
 	''' </summary>
-	Public Overrides Function OpenRecord(ByVal value As Object) As IMethodResult
+	Public Overrides Function OpenRecord(ByVal value As Object) As IMethodResult Implements ICharacteristicType.OpenRecord
 		' CInt(Nothing) is 0 in VB, so Nothing is rejected here too.
 		If CInt(value) = 0 Then
 			Return New MethodResult(MethodResultStatus.InvalidArguments, "Unable to open record where Id has not been specified.")
@@ -1076,7 +1082,7 @@ Public Class ItemBrand
 	''' <summary>
 	''' Fetch the list for a combo box
 	''' </summary>
-	Public Overrides Function FetchListForComboControl() As DataTable
+	Public Overrides Function FetchListForComboControl() As DataTable Implements ICharacteristicType.FetchListForComboControl
 		Return FetchListForComboControl(New FilterArguments)
 	End Function
 
@@ -1412,7 +1418,7 @@ Public Class ItemBrand
 	''' <summary>
 	''' Gets or Sets the Primary Key Value for this ItemBrand object
 	''' </summary>
-	Public Overrides Property ID() As Object
+	Public Overrides Property ID() As Object Implements IFileImportObjectValidator.ID
 		Get
 			' A DBNull key reads as 0, so CInt(ID) on an unsaved or cleared row gives 0.
 			' Setting Nothing stores DBNull.
@@ -1431,7 +1437,7 @@ Public Class ItemBrand
 	''' this instance is left holding the opened brand, and the validator's result is returned,
 	''' not the open result.
 	''' </summary>
-	Public Function ValidateRecordForImport(ByRef code As String, ByVal parentCode As String, ByVal requiredField As Boolean) As IMethodResult
+	Public Function ValidateRecordForImport(ByRef code As String, ByVal parentCode As String, ByVal requiredField As Boolean) As IMethodResult Implements IFileImportObjectValidator.ValidateRecordForImport
 
 		Try
 			Dim result As IMethodResult = FileImportGenericObjectValidator.ValidateObjectCode(code, requiredField)

@@ -182,7 +182,7 @@ Public Class LabelType
 #		End Region
 
 	<CLSCompliant(False)> _
-	Public Overrides Property ID() As Object
+	Public Overrides Property ID() As Object Implements IFileImportObjectValidator.ID
 		Get
 			' A DBNull key is reported as 0, the value that means an unsaved record.
 			If IsDBNull(mDataRow("LabelTypeID")) Then Return 0

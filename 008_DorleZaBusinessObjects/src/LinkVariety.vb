@@ -9,6 +9,7 @@ Imports System.ComponentModel.DataAnnotations
 Imports System.Reflection
 Imports DorleZa.BusinessObjects.LinkVariety.FilterArguments
 
+Imports Torvovia.Core
 Imports Torvovia.Core.MethodResult
 Imports Torvovia.Core.BaseBusinessClass
 Imports Torvovia.Core.BaseFilterArguments

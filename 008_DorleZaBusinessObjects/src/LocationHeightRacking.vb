@@ -90,12 +90,12 @@ Partial Public Class LocationHeightRacking
                 Return "LocationHeightRackingId"
             Case DISPLAY_FIELDNAME
                 Return DISPLAY_FIELDNAME
-            Case NameOf(IDataObjectExtended.DeletedDate)
-                Return NameOf(IDataObjectExtended.DeletedDate)
-            Case NameOf(IDataObjectExtended.CreatedDateTime)
-                Return NameOf(IDataObjectExtended.CreatedDateTime)
-            Case NameOf(IDataObjectExtended.ConcurTimeStamp)
-                Return NameOf(IDataObjectExtended.ConcurTimeStamp)
+            Case "DeletedDate"
+                Return "DeletedDate"
+            Case "CreatedDateTime"
+                Return "CreatedDateTime"
+            Case "ConcurTimeStamp"
+                Return "ConcurTimeStamp"
             Case Else
                 Throw New NotSupportedException("Using the property '" & m.Name & "' in filter expressions is not supported.")
         End Select
@@ -270,7 +270,7 @@ Partial Public Class LocationHeightRacking
     <DisplayFormat(DataFormatString:="{0:dd/MM/yy}")>
     Public Property DeletedDate() As DateTime
         Get
-            Return mDataRow.Item(NameOf([IDataObjectExtended].DeletedDate))
+            Return mDataRow.Item("DeletedDate")
         End Get
         Set(value As DateTime)
             ' DateTime.MinValue is folded into Constants.EmptyDateValue before the comparison, so
@@ -280,7 +280,7 @@ Partial Public Class LocationHeightRacking
             End If
 
             Me.RecordIsDeleted = value <> Constants.EmptyDateValue
-            mDataRow.Item(NameOf([IDataObjectExtended].DeletedDate)) = value
+            mDataRow.Item("DeletedDate") = value
         End Set
     End Property
 
@@ -292,10 +292,10 @@ Partial Public Class LocationHeightRacking
             ' The column has no default, so the value stays DBNull until AddNew sets it or a row
             ' is loaded, and reads as MinValue meanwhile. The INSERT command does not write this
             ' column.
-            If IsDBNull(mDataRow.Item(NameOf([IDataObjectExtended].CreatedDateTime))) Then
+            If IsDBNull(mDataRow.Item("CreatedDateTime")) Then
                 Return DateTime.MinValue
             Else
-                Return mDataRow.Item(NameOf([IDataObjectExtended].CreatedDateTime))
+                Return mDataRow.Item("CreatedDateTime")
             End If
         End Get
     End Property
@@ -307,14 +307,14 @@ Partial Public Class LocationHeightRacking
         Get
             ' An unsaved row has no timestamp yet, so this reads Nothing until the first save
             ' fills it.
-            If IsDBNull(mDataRow.Item(NameOf([IDataObjectExtended].ConcurTimeStamp))) Then
+            If IsDBNull(mDataRow.Item("ConcurTimeStamp")) Then
                 Return Nothing
             Else
-                Return CType(mDataRow(NameOf([IDataObjectExtended].ConcurTimeStamp)), Byte())
+                Return CType(mDataRow("ConcurTimeStamp"), Byte())
             End If
         End Get
         Set(value As Byte())
-            mDataRow.Item(NameOf([IDataObjectExtended].ConcurTimeStamp)) = value
+            mDataRow.Item("ConcurTimeStamp") = value
         End Set
     End Property
 
@@ -340,8 +340,8 @@ Partial Public Class LocationHeightRacking
         Me.RecordIsDeleted = False
         mDataRow = CreateDataRow() ' Create a new data row.
 
-        mDataRow(NameOf([IDataObjectExtended].CreatedDateTime)) = Date.Now
-        mDataRow(NameOf([IDataObjectExtended].DeletedDate)) = Constants.EmptyDateValue
+        mDataRow("CreatedDateTime") = Date.Now
+        mDataRow("DeletedDate") = Constants.EmptyDateValue
     End Sub
 
     ' =================================================================
@@ -401,7 +401,7 @@ Partial Public Class LocationHeightRacking
         MyBase.InitDataRow(dataRow, emptyDataRow, FieldNames.ToArray())
     End Sub
     Public Function GetIdByCode(value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 #Region "Open Record"
 
@@ -527,11 +527,11 @@ Partial Public Class LocationHeightRacking
                     End If
 
 
-                    If NameOf([IDataObjectExtended].ConcurTimeStamp).Length > 0 Then
+                    If "ConcurTimeStamp".Length > 0 Then
                         ' The new timestamp from the output parameter replaces the one in memory.
                         ' Without this, the next update on the same object would carry a stale
                         ' timestamp, match no row and fail as a concurrent edit.
-                        mDataRow(NameOf([IDataObjectExtended].ConcurTimeStamp)) = mDb.GetParameterValue(cmdCustomer, NameOf([IDataObjectExtended].ConcurTimeStamp))
+                        mDataRow("ConcurTimeStamp") = mDb.GetParameterValue(cmdCustomer, "ConcurTimeStamp")
                     End If
 
                     ' Runs while the row still carries its pending changes, before AcceptChanges
@@ -711,7 +711,7 @@ Partial Public Class LocationHeightRacking
     Protected Overrides Sub SaveRecordDbCommandCreateAddParameters(ByRef myDb As Database, myDbCommand As DbCommand, bIsInsert As Boolean)
 
         myDb.AddInParameter(myDbCommand, DISPLAY_FIELDNAME, DbType.Int32, RackingHeight)
-        myDb.AddInParameter(myDbCommand, NameOf([IDataObjectExtended].DeletedDate), DbType.DateTime, DeletedDate)
+        myDb.AddInParameter(myDbCommand, "DeletedDate", DbType.DateTime, DeletedDate)
 
         ' The cast needs the command to be a SqlCommand, so this only works against a SQL Server
         ' database. On insert the parameter only receives the new timestamp. On update it also
@@ -749,7 +749,7 @@ Partial Public Class LocationHeightRacking
 
 #Region "Save: Check Modified"
     Public Overrides Function IsTimeStampCurrent() As Boolean
-        If NameOf([IDataObjectExtended].ConcurTimeStamp).Length = 0 Then Return True
+        If "ConcurTimeStamp".Length = 0 Then Return True
         Dim filterArgs As New FilterArguments()
         With filterArgs
             .ClearFilterParameters()
@@ -988,7 +988,7 @@ Partial Public Class LocationHeightRacking
     Public Overrides Sub ReActivateRecord(ByVal value As Object)
 
         'ReActivate all records where Deleted Date is within 1 minute of the parent's Deleted date
-        If NameOf([IDataObjectExtended].DeletedDate).Length = 0 Then Exit Sub
+        If "DeletedDate".Length = 0 Then Exit Sub
 
         ' A separate instance is loaded and saved, so this object's row and flags are not changed
         ' by the reactivation.

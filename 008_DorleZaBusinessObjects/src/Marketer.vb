@@ -17,7 +17,7 @@ Public Class Marketer
     Implements IFileImportObjectValidator
 
     Public Const DISPLAY_FIELDNAME As String = "MarketerDescription"
-    Public ReadOnly Property DisplayClassName As String
+    Public ReadOnly Property DisplayClassName As String Implements ICharacteristicType.DisplayClassName
         Get
             Return ClassNameToText
         End Get
@@ -48,12 +48,12 @@ Public Class Marketer
         End Get
     End Property
 
-    Public Overrides ReadOnly Property FindMember() As String
+    Public Overrides ReadOnly Property FindMember() As String Implements ICharacteristicType.FindMember
         Get
             Return "MarketerCode"
         End Get
     End Property
-    Public Overrides ReadOnly Property PrimaryKeyFieldName() As String
+    Public Overrides ReadOnly Property PrimaryKeyFieldName() As String Implements ICharacteristicType.PrimaryKeyId
         Get
             Return "MarketerId"
         End Get
@@ -68,7 +68,7 @@ Public Class Marketer
             Return DISPLAY_FIELDNAME
         End Get
     End Property
-    Public Overrides ReadOnly Property TableName As String
+    Public Overrides ReadOnly Property TableName As String Implements ICharacteristicType.TableName
         Get
             Return TABLE_NAME
         End Get
@@ -78,7 +78,7 @@ Public Class Marketer
             Return MyBase.ObjectHasBeenUpdated
         End Get
     End Property
-    Public Overrides Property ID() As Object
+    Public Overrides Property ID() As Object Implements IFileImportObjectValidator.ID
         Get
             ' A DBNull key reads as 0, which the rest of the class treats as not yet saved.
             If IsDBNull(mDataRow("MarketerId")) = True Then
@@ -115,7 +115,7 @@ Public Class Marketer
     <RadPropertyKey(TABLE_NAME, DISPLAY_FIELDNAME)>
     <StringLength(50)>
     <Required(ErrorMessage:="Description is required")>
-    Public Property DescriptionField() As String
+    Public Property DescriptionField() As String Implements ICharacteristicType.DescriptionField
         Get
             Return CStr(mDataRow(DISPLAY_FIELDNAME))
         End Get
@@ -448,7 +448,7 @@ Public Class Marketer
     Public Overrides Function GetFieldNames() As String()
         Return Marketer.FieldNames.ToArray()
     End Function
-    Public Overrides Function OpenRecord(ByVal value As Object) As IMethodResult
+    Public Overrides Function OpenRecord(ByVal value As Object) As IMethodResult Implements ICharacteristicType.OpenRecord
         ' CInt turns Nothing into 0, which this compares against. Non-numeric input throws before
         ' any query runs.
         If CInt(value) = Nothing Then
@@ -979,7 +979,7 @@ Public Class Marketer
 
         Return dat
     End Function
-    Public Overrides Function FetchListForComboControl() As DataTable
+    Public Overrides Function FetchListForComboControl() As DataTable Implements ICharacteristicType.FetchListForComboControl
         Return Me.FetchListForComboControl(New Marketer.FilterArguments)
     End Function
     Public Overrides Function FetchListForComboControl(ByVal filterArgs As IFilterArguments) As DataTable

@@ -41,7 +41,7 @@ Public Class MasterDetailCreditDataProvider
     ''' <summary>
     ''' Field name that will be different in each situation
     ''' </summary>
-    Public Overrides ReadOnly Property CheckBoxDetailFieldName As String Implements IMasterDetailDataProvider.CheckBoxDetailFieldName
+    Public Overrides ReadOnly Property CheckBoxDetailFieldName As String
         Get
             ' Passes the base value through so the interface member is bound. The other selection
             ' and field-name properties below do the same, so any change to the base values also
@@ -53,7 +53,7 @@ Public Class MasterDetailCreditDataProvider
     ''' <summary>
     ''' Field name that will be different in each situation
     ''' </summary>
-    Public Overrides ReadOnly Property CheckBoxMasterFieldName As String Implements IMasterDetailDataProvider.CheckBoxMasterFieldName
+    Public Overrides ReadOnly Property CheckBoxMasterFieldName As String
         Get
             Return MyBase.CheckBoxMasterFieldName
         End Get
@@ -62,7 +62,7 @@ Public Class MasterDetailCreditDataProvider
     ''' <summary>
     ''' Whether the detail rows can be selected
     ''' </summary>
-    Public Overrides ReadOnly Property DetailSelectEnabled As Boolean Implements IMasterDetailDataProvider.DetailSelectEnabled
+    Public Overrides ReadOnly Property DetailSelectEnabled As Boolean
         Get
             Return MyBase.DetailSelectEnabled
         End Get
@@ -71,7 +71,7 @@ Public Class MasterDetailCreditDataProvider
     ''' <summary>
     ''' Whether the master rows can be selected
     ''' </summary>
-    Public Overrides ReadOnly Property MasterSelectEnabled As Boolean Implements IMasterDetailDataProvider.MasterSelectEnabled
+    Public Overrides ReadOnly Property MasterSelectEnabled As Boolean
         Get
             Return MyBase.MasterSelectEnabled
         End Get
@@ -80,7 +80,7 @@ Public Class MasterDetailCreditDataProvider
     ''' <summary>
     ''' Whether a quantity can be selected
     ''' </summary>
-    Public Overrides ReadOnly Property QuantitySelectEnabled As Boolean Implements IMasterDetailDataProvider.QuantitySelectEnabled
+    Public Overrides ReadOnly Property QuantitySelectEnabled As Boolean
         Get
             Return MyBase.QuantitySelectEnabled
         End Get
@@ -89,7 +89,7 @@ Public Class MasterDetailCreditDataProvider
     ''' <summary>
     ''' Field name of the selected quantity
     ''' </summary>
-    Public Overrides ReadOnly Property SelectedQuantityFieldName As String Implements IMasterDetailDataProvider.SelectedQuantityFieldName
+    Public Overrides ReadOnly Property SelectedQuantityFieldName As String
         Get
             Return MyBase.SelectedQuantityFieldName
         End Get
@@ -98,7 +98,7 @@ Public Class MasterDetailCreditDataProvider
     ''' <summary>
     ''' Field name of the total quantity
     ''' </summary>
-    Public Overrides ReadOnly Property TotalQuantityFieldName As String Implements IMasterDetailDataProvider.TotalQuantityFieldName
+    Public Overrides ReadOnly Property TotalQuantityFieldName As String
         Get
             Return MyBase.TotalQuantityFieldName
         End Get
@@ -116,7 +116,7 @@ Public Class MasterDetailCreditDataProvider
     ''' <summary>
     ''' Full access to the system arguments
     ''' </summary>
-    Public ReadOnly Property SysArgs As Torvovia.Interfaces.ISystemArguments Implements IMasterDetailDataProvider.SysArgs
+    Public ReadOnly Property SysArgs As Torvovia.Interfaces.ISystemArguments
         Get
             Return _sysArgs
         End Get

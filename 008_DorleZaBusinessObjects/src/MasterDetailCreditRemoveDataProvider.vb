@@ -21,7 +21,7 @@ Public Class MasterDetailCreditRemoveDataProvider
     ''' <summary>
     ''' Full access to the system arguments
     ''' </summary>
-    Public ReadOnly Property SysArgs As Torvovia.Interfaces.ISystemArguments Implements IMasterDetailDataProvider.SysArgs
+    Public ReadOnly Property SysArgs As Torvovia.Interfaces.ISystemArguments
         Get
             Return _sysArgs
         End Get
@@ -30,7 +30,7 @@ Public Class MasterDetailCreditRemoveDataProvider
     ''' <summary>
     ''' Field name that will be different in each situation
     ''' </summary>
-    Public Shadows ReadOnly Property CheckBoxDetailFieldName As String Implements IMasterDetailDataProvider.CheckBoxDetailFieldName
+    Public Shadows ReadOnly Property CheckBoxDetailFieldName As String
         Get
             ' Shadows hides the base member instead of overriding it, so a call through a
             ' MasterDetailBaseDataProvider reference bypasses this property. Every shadowing
@@ -43,7 +43,7 @@ Public Class MasterDetailCreditRemoveDataProvider
     ''' <summary>
     ''' Field name that will be different in each situation
     ''' </summary>
-    Public Shadows ReadOnly Property CheckBoxMasterFieldName As String Implements IMasterDetailDataProvider.CheckBoxMasterFieldName
+    Public Shadows ReadOnly Property CheckBoxMasterFieldName As String
         Get
             Return MyBase.CheckBoxMasterFieldName
         End Get
@@ -61,7 +61,7 @@ Public Class MasterDetailCreditRemoveDataProvider
     ''' <summary>
     ''' Whether the detail rows can be selected
     ''' </summary>
-    Public Shadows ReadOnly Property DetailSelectEnabled As Boolean Implements IMasterDetailDataProvider.DetailSelectEnabled
+    Public Shadows ReadOnly Property DetailSelectEnabled As Boolean
         Get
             Return MyBase.DetailSelectEnabled
         End Get
@@ -163,7 +163,7 @@ Public Class MasterDetailCreditRemoveDataProvider
     ''' <summary>
     ''' Whether the master rows can be selected
     ''' </summary>
-    Public Shadows ReadOnly Property MasterSelectEnabled As Boolean Implements IMasterDetailDataProvider.MasterSelectEnabled
+    Public Shadows ReadOnly Property MasterSelectEnabled As Boolean
         Get
             Return MyBase.MasterSelectEnabled
         End Get
@@ -172,7 +172,7 @@ Public Class MasterDetailCreditRemoveDataProvider
     ''' <summary>
     ''' Whether a quantity can be selected
     ''' </summary>
-    Public Shadows ReadOnly Property QuantitySelectEnabled As Boolean Implements IMasterDetailDataProvider.QuantitySelectEnabled
+    Public Shadows ReadOnly Property QuantitySelectEnabled As Boolean
         Get
             Return MyBase.QuantitySelectEnabled
         End Get
@@ -181,7 +181,7 @@ Public Class MasterDetailCreditRemoveDataProvider
     ''' <summary>
     ''' Field name of the selected quantity
     ''' </summary>
-    Public Shadows ReadOnly Property SelectedQuantityFieldName As String Implements IMasterDetailDataProvider.SelectedQuantityFieldName
+    Public Shadows ReadOnly Property SelectedQuantityFieldName As String
         Get
             Return MyBase.SelectedQuantityFieldName
         End Get
@@ -190,7 +190,7 @@ Public Class MasterDetailCreditRemoveDataProvider
     ''' <summary>
     ''' Field name of the total quantity
     ''' </summary>
-    Public Shadows ReadOnly Property TotalQuantityFieldName As String Implements IMasterDetailDataProvider.TotalQuantityFieldName
+    Public Shadows ReadOnly Property TotalQuantityFieldName As String
         Get
             Return MyBase.TotalQuantityFieldName
         End Get

@@ -30,49 +30,49 @@ Public Class MasterDetailDebitDataProvider : Inherits MasterDetailBaseDataProvid
     ''' <summary>
     ''' These overrides pass the base values through unchanged so that they implement the interface.
     ''' </summary>
-    Public Overrides ReadOnly Property CheckBoxDetailFieldName As String Implements IMasterDetailDataProvider.CheckBoxDetailFieldName
+    Public Overrides ReadOnly Property CheckBoxDetailFieldName As String
         Get
             Return MyBase.CheckBoxDetailFieldName
         End Get
     End Property
 
-    Public Overrides ReadOnly Property CheckBoxMasterFieldName As String Implements IMasterDetailDataProvider.CheckBoxMasterFieldName
+    Public Overrides ReadOnly Property CheckBoxMasterFieldName As String
         Get
             Return MyBase.CheckBoxMasterFieldName
         End Get
     End Property
 
-    Public Overrides ReadOnly Property DetailSelectEnabled As Boolean Implements IMasterDetailDataProvider.DetailSelectEnabled
+    Public Overrides ReadOnly Property DetailSelectEnabled As Boolean
         Get
             Return MyBase.DetailSelectEnabled
         End Get
     End Property
 
-    Public Overrides ReadOnly Property MasterSelectEnabled As Boolean Implements IMasterDetailDataProvider.MasterSelectEnabled
+    Public Overrides ReadOnly Property MasterSelectEnabled As Boolean
         Get
             Return MyBase.MasterSelectEnabled
         End Get
     End Property
 
-    Public Overrides ReadOnly Property QuantitySelectEnabled As Boolean Implements IMasterDetailDataProvider.QuantitySelectEnabled
+    Public Overrides ReadOnly Property QuantitySelectEnabled As Boolean
         Get
             Return MyBase.QuantitySelectEnabled
         End Get
     End Property
 
-    Public Overrides ReadOnly Property SelectedQuantityFieldName As String Implements IMasterDetailDataProvider.SelectedQuantityFieldName
+    Public Overrides ReadOnly Property SelectedQuantityFieldName As String
         Get
             Return MyBase.SelectedQuantityFieldName
         End Get
     End Property
 
-    Public Overrides ReadOnly Property TotalQuantityFieldName As String Implements IMasterDetailDataProvider.TotalQuantityFieldName
+    Public Overrides ReadOnly Property TotalQuantityFieldName As String
         Get
             Return MyBase.TotalQuantityFieldName
         End Get
     End Property
 
-    Public Overrides ReadOnly Property PackSelectedQuantityFieldName As String Implements IMasterDetailDataProvider.PackSelectedQuantityFieldName
+    Public Overrides ReadOnly Property PackSelectedQuantityFieldName As String
         Get
             Return MyBase.PackSelectedQuantityFieldName
         End Get

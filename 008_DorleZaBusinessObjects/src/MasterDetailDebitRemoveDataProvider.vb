@@ -16,13 +16,13 @@ Public Class MasterDetailDebitRemoveDataProvider
     ''' <summary>
     ''' Shadows, so the interface member exposes the base class value unchanged.
     ''' </summary>
-    Public Shadows ReadOnly Property CheckBoxDetailFieldName As String Implements Interfaces.IMasterDetailDataProvider.CheckBoxDetailFieldName
+    Public Shadows ReadOnly Property CheckBoxDetailFieldName As String
         Get
             Return MyBase.CheckBoxDetailFieldName
         End Get
     End Property
 
-    Public Shadows ReadOnly Property CheckBoxMasterFieldName As String Implements Interfaces.IMasterDetailDataProvider.CheckBoxMasterFieldName
+    Public Shadows ReadOnly Property CheckBoxMasterFieldName As String
         Get
             Return MyBase.CheckBoxMasterFieldName
         End Get
@@ -37,13 +37,13 @@ Public Class MasterDetailDebitRemoveDataProvider
         End Get
     End Property
 
-    Public Shadows ReadOnly Property DetailSelectEnabled As Boolean Implements Interfaces.IMasterDetailDataProvider.DetailSelectEnabled
+    Public Shadows ReadOnly Property DetailSelectEnabled As Boolean
         Get
             Return MyBase.DetailSelectEnabled
         End Get
     End Property
 
-    Public Overrides ReadOnly Property PackSelectedQuantityFieldName As String Implements Interfaces.IMasterDetailDataProvider.PackSelectedQuantityFieldName
+    Public Overrides ReadOnly Property PackSelectedQuantityFieldName As String
         Get
             Return MyBase.PackSelectedQuantityFieldName
         End Get
@@ -103,25 +103,25 @@ Public Class MasterDetailDebitRemoveDataProvider
         End Get
     End Property
 
-    Public Shadows ReadOnly Property MasterSelectEnabled As Boolean Implements Interfaces.IMasterDetailDataProvider.MasterSelectEnabled
+    Public Shadows ReadOnly Property MasterSelectEnabled As Boolean
         Get
             Return MyBase.MasterSelectEnabled
         End Get
     End Property
 
-    Public Shadows ReadOnly Property QuantitySelectEnabled As Boolean Implements Interfaces.IMasterDetailDataProvider.QuantitySelectEnabled
+    Public Shadows ReadOnly Property QuantitySelectEnabled As Boolean
         Get
             Return MyBase.QuantitySelectEnabled
         End Get
     End Property
 
-    Public Shadows ReadOnly Property SelectedQuantityFieldName As String Implements Interfaces.IMasterDetailDataProvider.SelectedQuantityFieldName
+    Public Shadows ReadOnly Property SelectedQuantityFieldName As String
         Get
             Return MyBase.SelectedQuantityFieldName
         End Get
     End Property
 
-    Public Shadows ReadOnly Property TotalQuantityFieldName As String Implements Interfaces.IMasterDetailDataProvider.TotalQuantityFieldName
+    Public Shadows ReadOnly Property TotalQuantityFieldName As String
         Get
             Return MyBase.TotalQuantityFieldName
         End Get

@@ -38,19 +38,19 @@ Public Class MasterDetailOriginalPalletDataProvider
         End Get
     End Property
 
-    Public Overrides ReadOnly Property CheckBoxDetailFieldName As String Implements IMasterDetailDataProvider.CheckBoxDetailFieldName
+    Public Overrides ReadOnly Property CheckBoxDetailFieldName As String
         Get
             Return MyBase.CheckBoxDetailFieldName
         End Get
     End Property
 
-    Public Overrides ReadOnly Property CheckBoxMasterFieldName As String Implements IMasterDetailDataProvider.CheckBoxMasterFieldName
+    Public Overrides ReadOnly Property CheckBoxMasterFieldName As String
         Get
             Return MyBase.CheckBoxMasterFieldName
         End Get
     End Property
 
-    Public Overrides ReadOnly Property DetailSelectEnabled As Boolean Implements IMasterDetailDataProvider.DetailSelectEnabled
+    Public Overrides ReadOnly Property DetailSelectEnabled As Boolean
         Get
             ' With selection off, the checkbox column is never added to the visible detail
             ' columns.
@@ -58,39 +58,39 @@ Public Class MasterDetailOriginalPalletDataProvider
         End Get
     End Property
 
-    Public Overrides ReadOnly Property MasterSelectEnabled As Boolean Implements IMasterDetailDataProvider.MasterSelectEnabled
+    Public Overrides ReadOnly Property MasterSelectEnabled As Boolean
         Get
             ' With selection off, the master checkbox column never becomes visible.
             Return False
         End Get
     End Property
 
-    Public Overrides ReadOnly Property QuantitySelectEnabled As Boolean Implements IMasterDetailDataProvider.QuantitySelectEnabled
+    Public Overrides ReadOnly Property QuantitySelectEnabled As Boolean
         Get
             ' With selection off, the selected quantity column never becomes visible.
             Return False
         End Get
     End Property
 
-    Public Overrides ReadOnly Property SelectedQuantityFieldName As String Implements IMasterDetailDataProvider.SelectedQuantityFieldName
+    Public Overrides ReadOnly Property SelectedQuantityFieldName As String
         Get
             Return MyBase.SelectedQuantityFieldName
         End Get
     End Property
 
-    Public Overrides ReadOnly Property PackSelectedQuantityFieldName As String Implements IMasterDetailDataProvider.PackSelectedQuantityFieldName
+    Public Overrides ReadOnly Property PackSelectedQuantityFieldName As String
         Get
             Return MyBase.PackSelectedQuantityFieldName
         End Get
     End Property
 
-    Public Overrides ReadOnly Property TotalQuantityFieldName As String Implements IMasterDetailDataProvider.TotalQuantityFieldName
+    Public Overrides ReadOnly Property TotalQuantityFieldName As String
         Get
             Return "Total Quantity"
         End Get
     End Property
 
-    Public ReadOnly Property PackQuantityFieldName As String Implements IMasterDetailDataProvider.PackQuantityFieldName
+    Public ReadOnly Property PackQuantityFieldName As String
         Get
             Return "Quantity"
         End Get

@@ -53,32 +53,32 @@ Public Class MasterDetailPalletDataProvider
         End Get
     End Property
 
-    Public Overrides ReadOnly Property CheckBoxDetailFieldName As String Implements IMasterDetailDataProvider.CheckBoxDetailFieldName
+    Public Overrides ReadOnly Property CheckBoxDetailFieldName As String
         Get
             Return MyBase.CheckBoxDetailFieldName
         End Get
     End Property
 
-    Public Overrides ReadOnly Property CheckBoxMasterFieldName As String Implements IMasterDetailDataProvider.CheckBoxMasterFieldName
+    Public Overrides ReadOnly Property CheckBoxMasterFieldName As String
         Get
             Return MyBase.CheckBoxMasterFieldName
         End Get
     End Property
 
-    Public Overrides ReadOnly Property DetailSelectEnabled As Boolean Implements IMasterDetailDataProvider.DetailSelectEnabled
+    Public Overrides ReadOnly Property DetailSelectEnabled As Boolean
         Get
             Return If(_allowPartPalletDespatch AndAlso Not _showOriginalPallets, True, False)
         End Get
     End Property
 
 
-    Public Overrides ReadOnly Property MasterSelectEnabled As Boolean Implements IMasterDetailDataProvider.MasterSelectEnabled
+    Public Overrides ReadOnly Property MasterSelectEnabled As Boolean
         Get
             Return MyBase.MasterSelectEnabled
         End Get
     End Property
 
-    Public Overrides ReadOnly Property QuantitySelectEnabled As Boolean Implements IMasterDetailDataProvider.QuantitySelectEnabled
+    Public Overrides ReadOnly Property QuantitySelectEnabled As Boolean
         Get
             ' This is the same rule as DetailSelectEnabled, but it is read from the registry
             ' on each call instead of from the values cached in the constructor.
@@ -86,31 +86,31 @@ Public Class MasterDetailPalletDataProvider
         End Get
     End Property
 
-    Public Overrides ReadOnly Property SelectedQuantityFieldName As String Implements IMasterDetailDataProvider.SelectedQuantityFieldName
+    Public Overrides ReadOnly Property SelectedQuantityFieldName As String
         Get
             Return MyBase.SelectedQuantityFieldName
         End Get
     End Property
 
-    Public Overrides ReadOnly Property PackSelectedQuantityFieldName As String Implements IMasterDetailDataProvider.PackSelectedQuantityFieldName
+    Public Overrides ReadOnly Property PackSelectedQuantityFieldName As String
         Get
             Return MyBase.PackSelectedQuantityFieldName
         End Get
     End Property
 
-    Public Overrides ReadOnly Property TotalQuantityFieldName As String Implements IMasterDetailDataProvider.TotalQuantityFieldName
+    Public Overrides ReadOnly Property TotalQuantityFieldName As String
         Get
             Return "Total Units"
         End Get
     End Property
 
-    Public ReadOnly Property TotalWeightFieldName As String Implements IMasterDetailDataProvider.TotalWeightFieldName
+    Public ReadOnly Property TotalWeightFieldName As String
         Get
             Return "Weight"
         End Get
     End Property
 
-    Public ReadOnly Property PackQuantityFieldName As String Implements IMasterDetailDataProvider.PackQuantityFieldName
+    Public ReadOnly Property PackQuantityFieldName As String
         Get
             Return "Units"
         End Get

@@ -1658,7 +1658,7 @@ Public Class MasterPurchaseOrderOperationalCost : Inherits BaseBusinessClass
     ''' <summary>
     ''' The characteristic parent of a cost is its master purchase order.
     ''' </summary>
-    Public Property ParentId As Integer Implements ICharacteristicParent.ParentId
+    Public Property ParentId As Integer
         Get
             Return MasterPurchaseOrderId
         End Get
@@ -1712,7 +1712,7 @@ Public Class MasterPurchaseOrderOperationalCost : Inherits BaseBusinessClass
     End Function
 #End Region
 #Region " IBaseObject "
-	 Public Function ListAsDataTableById(objectId As Integer) As DataTable
+	 Public Function ListAsDataTableById(objectId As Integer) As DataTable Implements ICharacteristicParent.ListAsDataTableById
         Dim args = New MasterPurchaseOrderOperationalCost.FilterArguments
         ' Zero or a negative id lists every row with an id other than -1, still limited by the
         ' default DeletedDate filter.
@@ -1724,7 +1724,7 @@ Public Class MasterPurchaseOrderOperationalCost : Inherits BaseBusinessClass
         Return ListAsDataTable(args)
     End Function
 
-	Public Function ListAsDataTableByParentId(parentId As Integer) As DataTable
+	Public Function ListAsDataTableByParentId(parentId As Integer) As DataTable Implements ICharacteristicParent.ListAsDataTableByParentId
         Dim args = New MasterPurchaseOrderOperationalCost.FilterArguments
         args.MasterPurchaseOrderId("=") = parentId
         Return ListAsDataTable(args)

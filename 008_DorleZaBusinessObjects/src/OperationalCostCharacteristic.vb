@@ -94,7 +94,7 @@ Public Class OperationalCostCharacteristic
         End Set
     End Property
 
-    Public ReadOnly Property CharacteristicPriorityValue As Integer
+    Public ReadOnly Property CharacteristicPriorityValue As Integer Implements ICharacteristicValue.CharacteristicPriorityValue
         Get
             Return CharacteristicType.PriorityValue
         End Get
@@ -307,7 +307,7 @@ Public Class OperationalCostCharacteristic
         End Set
     End Property
 
-    Public Property CharacteristicTypeId As Integer
+    Public Property CharacteristicTypeId As Integer Implements ICharacteristicValue.CharacteristicTypeId
         Get
             Return CInt(mDataRow(DISPLAY_FIELDNAME))
         End Get
@@ -352,7 +352,7 @@ Public Class OperationalCostCharacteristic
 
 
     <DataMember()>
-    Public Property CharacteristicParentId As Integer
+    Public Property CharacteristicParentId As Integer Implements ICharacteristicValue.CharacteristicParentId
         Get
             Return CInt(mDataRow(FieldNames.CharacteristicParentId))
         End Get
@@ -405,7 +405,7 @@ Public Class OperationalCostCharacteristic
 
 
     <DataMember()>
-    Public Property FromDate As Date
+    Public Property FromDate As Date Implements ICharacteristicValue.FromDate
         Get
             Return CDate(mDataRow(FieldNames.FromDate))
         End Get
@@ -416,7 +416,7 @@ Public Class OperationalCostCharacteristic
 
 
     <DataMember()>
-    Public Property ToDate As Date
+    Public Property ToDate As Date Implements ICharacteristicValue.ToDate
         Get
             Return CDate(mDataRow(FieldNames.ToDate))
         End Get
@@ -568,7 +568,7 @@ Public Class OperationalCostCharacteristic
 
     Public Function GetIdByCode(ByVal value As String) As Integer
 
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
 
     End Function
 

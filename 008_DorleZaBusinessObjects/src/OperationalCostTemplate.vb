@@ -404,7 +404,7 @@ Public Class OperationalCostTemplate
     End Sub
 
     Public Function GetIdByCode(ByVal value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
 
     End Function
 
@@ -1317,7 +1317,7 @@ Public Class OperationalCostTemplate
 
     End Sub
 
-    Public Property ParentId As Integer Implements ICharacteristicParent.ParentId
+    Public Property ParentId As Integer
         Get
             Throw New NotImplementedException
         End Get
@@ -1353,7 +1353,7 @@ WHERE (OperationalCostTemplateId = @TemplateId)"
 
     End Function
 
-    Public Function GetBusinessObject(objectId As Integer) As BaseBusinessClass
+    Public Function GetBusinessObject(objectId As Integer) As BaseBusinessClass Implements ICharacteristicParent.GetBusinessObject
         Dim value As New OperationalCostTemplate(mSysArgs, mDbTransaction)
         value.OpenRecord(objectId)
         Return value
@@ -1377,7 +1377,7 @@ WHERE (OperationalCostTemplateId = @TemplateId)"
                                                                    OperationalCostCharacteristic.FieldNames.ToDate)
     End Function
 
-    Public Function ListAsDataTableById(objectId As Integer) As DataTable
+    Public Function ListAsDataTableById(objectId As Integer) As DataTable Implements ICharacteristicParent.ListAsDataTableById
         Dim args As New FilterArguments
         ' An id of 0 or less lists every record whose id is not -1. For example,
         ' ListAsDataTableById(0) returns the whole list.
@@ -1389,12 +1389,12 @@ WHERE (OperationalCostTemplateId = @TemplateId)"
         Return ListAsDataTable(args)
     End Function
 
-    Public Function ListAsDataTableByParentId(parentId As Integer) As DataTable
+    Public Function ListAsDataTableByParentId(parentId As Integer) As DataTable Implements ICharacteristicParent.ListAsDataTableByParentId
         ' The parent id is used directly as the template id.
         Return ListAsDataTableById(parentId)
     End Function
 
-    Public ReadOnly Property IdFieldName As String
+    Public ReadOnly Property IdFieldName As String Implements ICharacteristicParent.IdFieldName
         Get
             Return FieldNames.OperationalCostTemplateId
         End Get

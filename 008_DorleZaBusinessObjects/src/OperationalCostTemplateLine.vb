@@ -63,7 +63,7 @@ Public Class OperationalCostTemplateLine
     ''' The query runs again on every read. Any exception is swallowed into an empty list, so a
     ''' failed query looks the same as a line with no characteristics.
     ''' </summary>
-    Public ReadOnly Property Characteristics As IEnumerable(Of OperationalCostCharacteristic) Implements ICharacteristicParent.Characteristics
+    Public ReadOnly Property Characteristics As IEnumerable(Of OperationalCostCharacteristic)
         Get
             Try
                 Dim cc As New OperationalCostCharacteristic(mSysArgs, mDbTransaction)
@@ -1672,7 +1672,7 @@ Public Class OperationalCostTemplateLine
     End Property
 
 
-    Public Function GetBusinessObject(objectId As Integer) As BaseBusinessClass
+    Public Function GetBusinessObject(objectId As Integer) As BaseBusinessClass Implements ICharacteristicParent.GetBusinessObject
         Dim businessObject As New OperationalCostTemplateLine(mSysArgs, mDbTransaction)
         businessObject.OpenRecord(objectId)
         Return businessObject
@@ -1702,7 +1702,7 @@ Public Class OperationalCostTemplateLine
                                                                                                                                                })
         End With
     End Function
-    Public Function ListAsDataTableById(ByVal objectId As Integer) As DataTable
+    Public Function ListAsDataTableById(ByVal objectId As Integer) As DataTable Implements ICharacteristicParent.ListAsDataTableById
         Dim fa As New OperationalCostTemplateLine.FilterArguments
         With fa
             ' An id of zero or less lists every row whose id is not -1 instead of filtering on one
@@ -1718,12 +1718,29 @@ Public Class OperationalCostTemplateLine
         End With
     End Function
 
-    Public Function ListAsDataTableByParentId(ByVal parentId As Integer) As DataTable
+    Public Function ListAsDataTableByParentId(ByVal parentId As Integer) As DataTable Implements ICharacteristicParent.ListAsDataTableByParentId
         Dim fa As New OperationalCostTemplateLine.FilterArguments
         With fa
             .OperationalCostTemplateId = parentId
             Return Me.ListAsDataTable(fa)
         End With
+    End Function
+
+    ''' <summary>
+    ''' The distinct templates of the given lines, read 1000 lines at a time; a failure comes back inside the ReturnValue.
+    ''' </summary>
+    Public Function FetchParentIds(ByVal costIds As IEnumerable(Of Integer)) As ReturnValue(Of IEnumerable(Of Integer)) Implements ICharacteristicParent.FetchParentIds
+        Try
+            Dim resultTable As New DataTable
+            For Each idBatch In costIds.InBatches(1000)
+                Dim args As New FilterArguments
+                args.AddParameter(TABLE_NAME, FieldNames.Id, DbType.Int32, idBatch.ToList, "IN")
+                resultTable.Merge(MyBase.FetchListWithProperties(args, {FieldNames.OperationalCostTemplateId}))
+            Next
+            Return New ReturnValue(Of IEnumerable(Of Integer))((From dr As DataRow In resultTable Select dr.NzInt(FieldNames.OperationalCostTemplateId)).Distinct)
+        Catch ex As Exception
+            Return New ReturnValue(Of IEnumerable(Of Integer))(New MethodResult(ex))
+        End Try
     End Function
 
 #Region "Filter Arguments"

@@ -30,7 +30,7 @@ Partial Public Class OrderLine
 
 #Region "Get Id By Unique Field"
     Function GetIdByCode(ByVal value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 #End Region
 

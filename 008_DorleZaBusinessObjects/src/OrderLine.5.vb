@@ -28,7 +28,7 @@ Partial Public Class OrderLine
   ''' <summary>
   ''' An unsaved or cleared record reads back as 0, because the setter stores Nothing as DBNull.
   ''' </summary>
-  Public Overrides Property ID As Object
+  Public Overrides Property ID As Object Implements IAllocationOrderLine.ID
     Get
       If IsDBNull(mDataRow("OrderLineID")) Then
         Return 0
@@ -48,7 +48,7 @@ Partial Public Class OrderLine
   ''' <summary>
   ''' CInt throws if the column holds DBNull, so this must be set before it is read.
   ''' </summary>
-  Public Property OrderUnitTypeId As Integer
+  Public Property OrderUnitTypeId As Integer Implements IAllocationOrderLine.OrderUnitTypeId
     Get
       Return CInt(mDataRow("OrderUnitTypeID"))
     End Get
@@ -189,7 +189,7 @@ Partial Public Class OrderLine
     End Using
   End Function
 
-  Public Function GetDespatchSubProductCount() As Integer
+  Public Function GetDespatchSubProductCount() As Integer Implements IAllocationOrderLine.GetDespatchSubProductCount
     Dim pArgs = New OrderLine.FilterArguments()
     pArgs.Id("=") = ID
 
@@ -232,7 +232,7 @@ Partial Public Class OrderLine
     End Using
   End Function
 
-  Public Function GetProductIdClosure(options As IOrderAllocationOptions) As IEnumerable(Of Integer)
+  Public Function GetProductIdClosure(options As IOrderAllocationOptions) As IEnumerable(Of Integer) Implements IAllocationOrderLine.GetProductIdClosure
     Return New Product(mSysArgs, mDbTransaction).GetProductIdClosure(Me, options)
   End Function
 
@@ -370,7 +370,7 @@ Partial Public Class OrderLine
   ''' Setting Quantity or PricePerUnit recalculates Amount. Writing the row column directly does
   ''' not.
   ''' </summary>
-  Public Property Quantity As Decimal
+  Public Property Quantity As Decimal Implements IAllocationOrderLine.Quantity
     Get
       Return CDec(mDataRow("Quantity"))
     End Get

@@ -333,7 +333,7 @@ $" HAVING (dbo.OrderLine.DeletedDate >= GETDATE()) And (dbo.OrderLine.OrderID = 
     End Function
 
 
-    Public Function OpenAutoTransferOrderLine(ByVal myDespatch As Despatch, ByVal myOrder As Order, group As IGrouping(Of Integer, Pack), ByVal errMsg As String) As IMethodResult Implements IAllocationOrderLine.OpenAutoTransferOrderLine
+    Public Function OpenAutoTransferOrderLine(ByVal myDespatch As Despatch, ByVal myOrder As Order, group As IGrouping(Of Integer, Pack), ByVal errMsg As String) As IMethodResult
         '-------------------------------------------------------------------------------------------------------------------
         ' Opens or Creates an Order line for auto-transfer of pack unit types to a despatch
         '------------------------------------------------------------------------------------------------------------------

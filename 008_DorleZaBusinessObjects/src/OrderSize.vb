@@ -117,7 +117,7 @@ Public Class OrderSize
     ''' <summary>
     ''' A DBNull id reads as 0, the value that RecordData and OpenRecord treat as "no record yet".
     ''' </summary>
-    Public Overrides Property ID As Object
+    Public Overrides Property ID As Object Implements Interfaces.IFileImportObjectValidator.ID
         Get
             If IsDBNull(mDataRow("OrderSizeID")) Then
                 Return 0
@@ -277,7 +277,7 @@ Public Class OrderSize
     ''' <returns>Returns the Order Size Id if it exists, otherwise 0 will be returned</returns>
     ''' <remarks></remarks>
     Public Function GetIdByCode(ByVal value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 
     Public Overrides Function GetFieldNames() As String()

@@ -264,7 +264,7 @@ Public Class OrderStatus
     End Sub
 
     Public Function GetIdByCode(ByVal value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
     Public Overrides Function GetFieldNames() As String()
         Return FieldNames.ToArray

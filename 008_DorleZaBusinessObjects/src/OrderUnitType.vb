@@ -123,7 +123,7 @@ Public Class OrderUnitType
     ''' as 0. Elsewhere 0 marks an unsaved record: RecordData sets mbIsNew from it and
     ''' OpenRecord rejects it.
     ''' </summary>
-    Public Overrides Property ID As Object
+    Public Overrides Property ID As Object Implements IFileImportObjectValidator.ID
         Get
             If IsDBNull(mDataRow("OrderUnitTypeID")) Then
                 Return 0

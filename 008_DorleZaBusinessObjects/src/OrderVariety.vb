@@ -122,7 +122,7 @@ Public Class OrderVariety
     End Property
 #Region " Properties & DB Column Mappings "
 
-    Public Overrides Property ID() As Object
+    Public Overrides Property ID() As Object Implements DorleZa.Interfaces.IFileImportObjectValidator.ID
         Get
             ' DBNull is reported as 0. The rest of the class treats an id of 0 as "not yet saved",
             ' for example in OpenRecord, Clone and RecordData.

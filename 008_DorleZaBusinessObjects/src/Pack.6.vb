@@ -418,7 +418,7 @@ Partial Public Class Pack
     <RadPropertyKey("[dbo].[Pack]", "PackNumber")>
     <StringLength(8)>
     <Required(ErrorMessage:="Number is required")>
-    Public Property LookupField() As String
+    Public Property LookupField() As String Implements IBulkTransactionClass.LookupField
         Get
             Return mDataRow(DISPLAY_FIELDNAME)
         End Get

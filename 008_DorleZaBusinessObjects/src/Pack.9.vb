@@ -260,7 +260,7 @@ Partial Public Class Pack
   ''' <summary>
   ''' Only drops the reference; the transaction itself is neither committed nor rolled back here.
   ''' </summary>
-  Public Sub ClearTransaction() Implements IBulkTransactionClass.ClearTransaction
+  Public Sub ClearTransaction()
     mDbTransaction = Nothing
   End Sub
 

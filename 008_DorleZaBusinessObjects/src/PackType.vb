@@ -265,13 +265,13 @@ Public Class PackType
         End Get
     End Property
 
-    Public Overrides ReadOnly Property FindMember() As String
+    Public Overrides ReadOnly Property FindMember() As String Implements ICharacteristicType.FindMember
         Get
             Return FieldNames.PackTypeCode
         End Get
     End Property
 
-    Public Overrides ReadOnly Property PrimaryKeyFieldName As String
+    Public Overrides ReadOnly Property PrimaryKeyFieldName As String Implements ICharacteristicType.PrimaryKeyId
         Get
             Return FieldNames.PackTypeId
         End Get
@@ -289,7 +289,7 @@ Public Class PackType
         End Get
     End Property
 
-    Public Overrides ReadOnly Property TableName() As String
+    Public Overrides ReadOnly Property TableName() As String Implements ICharacteristicType.TableName
         Get
             Return TABLE_NAME
         End Get
@@ -305,7 +305,7 @@ Public Class PackType
     ''' DBNull reads as 0, so a new, unsaved row reports ID 0. Setting Nothing or DBNull stores
     ''' DBNull.
     ''' </summary>
-    Public Overrides Property ID() As Object
+    Public Overrides Property ID() As Object Implements IFileImportObjectValidator.ID
         Get
             If IsDBNull(Me.mDataRow(FieldNames.PackTypeId)) Then
                 Return 0
@@ -341,7 +341,7 @@ Public Class PackType
     <Required(ErrorMessage:="Description is required")> _
     <StringLength(50)> _
     <DisplayName("Description")> _
-    Public Property DescriptionField() As String
+    Public Property DescriptionField() As String Implements ICharacteristicType.DescriptionField
         Get
             Return CStr(mDataRow(FieldNames.PackTypeDescription))
         End Get
@@ -583,7 +583,7 @@ Public Class PackType
         Return PackType.FieldNames.ToArray()
     End Function
 
-    Public Overrides Function OpenRecord(ByVal value As Object) As IMethodResult
+    Public Overrides Function OpenRecord(ByVal value As Object) As IMethodResult Implements ICharacteristicType.OpenRecord
         ' CInt(Nothing) is also 0, so a missing value returns RecordNotFound without a query.
         If CInt(value) = 0 Then
             Return New MethodResult(IMethodResult.MethodResultStatus.RecordNotFound, "Unable to open record where Id has not been specified.")
@@ -1211,7 +1211,7 @@ Public Class PackType
 
     Const LIST_SQL_ORDER_BY As String = " ORDER BY " & FieldNames.PackTypeDescription
 
-    Public Overrides Function FetchListForComboControl() As DataTable
+    Public Overrides Function FetchListForComboControl() As DataTable Implements ICharacteristicType.FetchListForComboControl
         Return FetchListForComboControl(New FilterArguments)
     End Function
 

@@ -127,7 +127,7 @@ Public Class PackagingMaterialSet
     ''' <returns></returns>
     ''' <remarks></remarks>
     <Browsable(False)>
-    Public Overrides Property ID() As Object
+    Public Overrides Property ID() As Object Implements IFileImportObjectValidator.ID
         Get
             ' A null id reads as 0. OpenRecord, DeleteRecord and RecordData all treat 0 as no
             ' record.
@@ -305,7 +305,7 @@ Public Class PackagingMaterialSet
         InitDataRow(dataRow, tempPackagingMaterialSet, PackagingMaterialSet.FieldNames.ToArray)
     End Sub
     Public Function GetIdByCode(value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
     Public Overrides Function GetFieldNames() As String()
         Return FieldNames.ToArray

@@ -345,7 +345,7 @@ Public Class PackagingMaterialSetMaterial
             .AddNew()
           Else
             Dim res As IMethodResult = .OpenRecord(Me.PackagingMaterialSetId)
-            If res.Result <> BaseBusinessClass.MethodResultConstants.Success Then
+            If res.Result <> MethodResultStatus.Success Then
               ' The cache is cleared before throwing, so the next access starts again from a fresh
               ' object.
               _packagingMaterialSet = Nothing
@@ -389,7 +389,7 @@ Public Class PackagingMaterialSetMaterial
             .AddNew()
           Else
             Dim res As IMethodResult = .OpenRecord(Me.PackagingMaterialId)
-            If res.Result <> BaseBusinessClass.MethodResultConstants.Success Then
+            If res.Result <> MethodResultStatus.Success Then
               _packagingMaterial = Nothing
               Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & res.ErrorMessage)
             End If
@@ -568,7 +568,7 @@ Public Class PackagingMaterialSetMaterial
 		' Nothing and 0 both convert to 0 and are refused. A value that cannot be converted makes
 		' CInt throw.
 		If CInt(value) = 0 Then
-			Return New MethodResult(BaseBusinessClass.MethodResultConstants.Failure, "Unable to open record where Id has not been specified.")
+			Return New MethodResult(MethodResultStatus.Failure, "Unable to open record where Id has not been specified.")
 		Else
 			Dim filterArgs As New FilterArguments()
 			With filterArgs
@@ -610,9 +610,9 @@ Public Class PackagingMaterialSetMaterial
         If mSysArgs.DalvaVanProvider.SaveRecordData(Me, methRes.ErrorMessage) Then
           ' Events are broadcast only after the provider reports success.
           If broadCastEvents Then Me.Broadcast(myZalbeRexAction, Me.ID)
-          methRes.Result = MethodResultConstants.Success
+          methRes.Result = MethodResultStatus.Success
         Else
-          methRes.Result = MethodResultConstants.SaveRecordUnsuccessful
+          methRes.Result = MethodResultStatus.SaveRecordUnsuccessful
         End If
         Return methRes
       Case Else   ' ISystemArguments.ClientTypeIndex.FormsClient.  Leave as is
@@ -631,7 +631,7 @@ Public Class PackagingMaterialSetMaterial
         '
         ' Saving without changes makes no sense and would fail the timestamp check
         '
-        If Not Me.HasChanges Then Return New MethodResult(MethodResultConstants.Success)
+        If Not Me.HasChanges Then Return New MethodResult(MethodResultStatus.Success)
 
         Try
           Dim myDbCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
@@ -641,7 +641,7 @@ Public Class PackagingMaterialSetMaterial
           ' before it can be saved again.
           If Data.ExecuteNonQuery(mSysArgs, Me.mDbTransaction, myDbCommand) = 0 Then
             ReOpenRequired = True
-            Return New MethodResult(MethodResultConstants.ConcurrencyError)
+            Return New MethodResult(MethodResultStatus.ConcurrencyError)
           End If
           If mbIsNew Then
             ' Only an insert reads back the identity; an update keeps the key it already had.
@@ -661,7 +661,7 @@ Public Class PackagingMaterialSetMaterial
           ' this, the next save builds an UPDATE against the key just saved.
           OldId = Me.ID
           mbIsNew = False
-          methResult.Result = MethodResultConstants.Success
+          methResult.Result = MethodResultStatus.Success
         Catch ex As Exception
           methResult = New MethodResult("Error Saving Packaging Material Set Material", ex)
         End Try
@@ -690,9 +690,9 @@ Public Class PackagingMaterialSetMaterial
       Case ISystemArguments.ClientTypeIndex.Service, ISystemArguments.ClientTypeIndex.WebClient
         Dim methRes As New MethodResult
         If mSysArgs.DalvaVanProvider.SaveCheckedListData(Me, parentObjectTypeName, parentId, checkedValues, unCheckedValues, optionalArgument, methRes.ErrorMessage) Then
-          methRes.Result = MethodResultConstants.Success
+          methRes.Result = MethodResultStatus.Success
         Else
-          methRes.Result = MethodResultConstants.SaveRecordUnsuccessful
+          methRes.Result = MethodResultStatus.SaveRecordUnsuccessful
         End If
         Return methRes
       Case Else   ' ISystemArguments.ClientTypeIndex.FormsClient.  Leave as is
@@ -705,7 +705,7 @@ Public Class PackagingMaterialSetMaterial
             If Not RecordExists(filterArgs) Then
               AddNew()
               Dim methRes As IMethodResult = SaveRecord(False)
-              If methRes.Result <> MethodResultConstants.Success Then Return methRes
+              If methRes.Result <> MethodResultStatus.Success Then Return methRes
             End If
           Next
           '
@@ -718,12 +718,12 @@ Public Class PackagingMaterialSetMaterial
               ' EnforceDelete stays True on this object after the method returns.
               Me.EnforceDelete = True
               Dim methRes As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
-              If methRes.Result <> MethodResultConstants.Success Then Return methRes
+              If methRes.Result <> MethodResultStatus.Success Then Return methRes
             End If
           Next
         End With
 
-        Return New MethodResult(MethodResultConstants.Success)
+        Return New MethodResult(MethodResultStatus.Success)
     End Select
 
 	End Function
@@ -882,16 +882,16 @@ Public Class PackagingMaterialSetMaterial
 		' Equals(0) only matches a boxed Integer zero. A zero held in another numeric type goes on
 		' to the delete path.
 		If value.Equals(0) Then
-			Return New MethodResult(BaseBusinessClass.MethodResultConstants.Failure, "Unable to delete " & Me.ClassNameAsWords & " & record where PackagingMaterialSetMaterialId has not been specified.")
+			Return New MethodResult(MethodResultStatus.Failure, "Unable to delete " & Me.ClassNameAsWords & " & record where PackagingMaterialSetMaterialId has not been specified.")
 		Else
       Select Case mSysArgs.ClientType
         Case ISystemArguments.ClientTypeIndex.Service, ISystemArguments.ClientTypeIndex.WebClient
           Dim methRes As New MethodResult
           If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methRes.ErrorMessage) Then
             If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
-            methRes.Result = MethodResultConstants.Success
+            methRes.Result = MethodResultStatus.Success
           Else
-            methRes.Result = MethodResultConstants.DeleteRecordUnsuccessful
+            methRes.Result = MethodResultStatus.DeleteRecordUnsuccessful
           End If
           Return methRes
         Case Else   ' ISystemArguments.ClientTypeIndex.FormsClient.  Leave as is
@@ -904,16 +904,16 @@ Public Class PackagingMaterialSetMaterial
             ' Ignore deleting records whose deleted date is already in the past.
             '
             If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
-              Return New MethodResult(BaseBusinessClass.MethodResultConstants.Success)
+              Return New MethodResult(MethodResultStatus.Success)
             End If
-            If methResult.Result <> BaseBusinessClass.MethodResultConstants.Success Then Return methResult
+            If methResult.Result <> MethodResultStatus.Success Then Return methResult
             '
             methResult = Me.DeleteRecordOK(value, True)
-            If methResult.Result <> BaseBusinessClass.MethodResultConstants.Success Then Return methResult
+            If methResult.Result <> MethodResultStatus.Success Then Return methResult
 
             ' This class defines no child records, so DeleteChildren always returns Success.
             methResult = Me.DeleteChildren(CInt(value), broadCastEvents, ignoreWarnings)
-            If methResult.Result <> BaseBusinessClass.MethodResultConstants.Success Then Return methResult
+            If methResult.Result <> MethodResultStatus.Success Then Return methResult
 
             '=============  Not EnforcedDelete Start
 
@@ -932,7 +932,7 @@ Public Class PackagingMaterialSetMaterial
             RecordIsDeleted = True
             DeleteRecordAudit()
             If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
-            Return New MethodResult(BaseBusinessClass.MethodResultConstants.Success)
+            Return New MethodResult(MethodResultStatus.Success)
 
           Catch ex As Exception
             ' A SqlException with this error code has its message reworded by
@@ -949,14 +949,14 @@ Public Class PackagingMaterialSetMaterial
 	End Function
 
 	Public Overrides Function DeleteRecordOK(ByVal value As Object, ByVal ignoreWarnings As Boolean) As IMethodResult
-    Dim res As New MethodResult(BaseBusinessClass.MethodResultConstants.Failure)
+    Dim res As New MethodResult(MethodResultStatus.Failure)
 
     Select Case mSysArgs.ClientType
       Case ISystemArguments.ClientTypeIndex.Service, ISystemArguments.ClientTypeIndex.WebClient
         If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, res.ErrorMessage, res.WarningMessage, ignoreWarnings) Then
-          res.Result = BaseBusinessClass.MethodResultConstants.Success
+          res.Result = MethodResultStatus.Success
         Else
-          res.Result = MethodResultConstants.Failure
+          res.Result = MethodResultStatus.Failure
         End If
         Return res
       Case Else   ' ISystemArguments.ClientTypeIndex.FormsClient.  Leave as is
@@ -969,12 +969,12 @@ Public Class PackagingMaterialSetMaterial
 
 				If ignoreWarnings Then
 					'Ignore warning messages
-					Return New MethodResult(BaseBusinessClass.MethodResultConstants.Success)
+					Return New MethodResult(MethodResultStatus.Success)
 				End If
 
 				If Len(res.WarningMessage) > 0 Then Return res
 
-				res.Result = BaseBusinessClass.MethodResultConstants.Success
+				res.Result = MethodResultStatus.Success
 				Return res
 
     End Select
@@ -996,7 +996,7 @@ Public Class PackagingMaterialSetMaterial
 
 	Protected Overrides Function DeleteChildren(ByVal value As Object, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As IMethodResult
 		Try
-			Return New MethodResult(BaseBusinessClass.MethodResultConstants.Success)
+			Return New MethodResult(MethodResultStatus.Success)
 		Catch ex As Exception
 			Return New MethodResult("Error deleting child records for Packaging Material Set Material", ex)
 		End Try
@@ -1045,7 +1045,7 @@ Public Class PackagingMaterialSetMaterial
 		Dim obj As New PackagingMaterialSetMaterial(mSysArgs, mDbTransaction)
 		Dim methResult As IMethodResult = obj.OpenRecord(value)
 
-		If methResult.Result <> MethodResultConstants.Success Then
+		If methResult.Result <> MethodResultStatus.Success Then
 			Throw New ApplicationException(methResult.ErrorMessage)
 		End If
 		' This is taken before DeletedDate is cleared and set one minute earlier than the stored
@@ -1054,7 +1054,7 @@ Public Class PackagingMaterialSetMaterial
 		Dim originalDeletedDate As Date = obj.DeletedDate.AddMinutes(-1)
 		obj.DeletedDate = Constants.EmptyDateValue
 		methResult = obj.SaveRecord()
-		If methResult.Result <> MethodResultConstants.Success Then
+		If methResult.Result <> MethodResultStatus.Success Then
 			Throw New ApplicationException(methResult.ErrorMessage)
 		End If
 		ReActivateChildRecords(value, originalDeletedDate)

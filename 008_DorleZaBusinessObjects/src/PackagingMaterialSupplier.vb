@@ -314,7 +314,7 @@ Public Class PackagingMaterialSupplier
     End Sub
 
     Public Function GetIdByCode(ByVal value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 
 #Region "GetFieldNames"

@@ -313,9 +313,9 @@ Public Class PackingMode
         Dim audit As zalbeRexAction
 
         If mbIsNew Then
-            audit = zalbeRexAction.rAdd
+            audit = IObjectEvents.zalbeRexAction.rAdd
         Else
-            audit = zalbeRexAction.rUpdate
+            audit = IObjectEvents.zalbeRexAction.rUpdate
         End If
 
         ' Service and desktop clients hand the whole save to DalvaVanProvider, and local validation
@@ -606,7 +606,7 @@ Public Class PackingMode
                 deleteResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, deleteResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(zalbeRexAction.rDelete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.rDelete, ID)
                     End If
                     deleteResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -658,7 +658,7 @@ Public Class PackingMode
             DeleteRecordAudit()
 
             If broadCastEvents Then
-                Broadcast(zalbeRexAction.rDelete, value)
+                Broadcast(IObjectEvents.zalbeRexAction.rDelete, value)
             End If
 
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)

@@ -293,7 +293,7 @@ Partial Public Class Packrun
         Dim dt As New DataTable
 
         Dim args As New vw_RunPackoutTipped.FilterArguments()
-        args("=") = packrunId
+        args.Id("=") = packrunId
 
         dt = New vw_RunPackoutTipped(mSysArgs).ListAsDataTable(args)
 

@@ -239,13 +239,13 @@ Partial Public Class Packrun
         End Get
     End Property
 
-    Public Overrides ReadOnly Property FindMember() As String
+    Public Overrides ReadOnly Property FindMember() As String Implements ICharacteristicType.FindMember
         Get
             Return DISPLAY_FIELDNAME
         End Get
     End Property
 
-    Public Overrides ReadOnly Property PrimaryKeyFieldName() As String
+    Public Overrides ReadOnly Property PrimaryKeyFieldName() As String Implements ICharacteristicType.PrimaryKeyId
         Get
             Return "PackrunId"
         End Get
@@ -275,7 +275,7 @@ Partial Public Class Packrun
     ''' Validation requires a value and allows at most 50 characters for the code.
     ''' </summary>
     <DisplayName("Code"), RadPropertyKey("[dbo].[Packrun]", "PackrunCode"), StringLength(50), Required(ErrorMessage:="Code is required")> _
-    Public Property DescriptionField() As String
+    Public Property DescriptionField() As String Implements ICharacteristicType.DescriptionField
         Get
             Return CStr(mDataRow(DISPLAY_FIELDNAME))
         End Get
@@ -286,7 +286,7 @@ Partial Public Class Packrun
         End Set
     End Property
 
-    Public Overrides Function FetchListForComboControl() As DataTable
+    Public Overrides Function FetchListForComboControl() As DataTable Implements ICharacteristicType.FetchListForComboControl
         ' A default filter is used, so the combo list is built with no extra criteria from this
         ' record.
         Dim filter As New Packrun.FilterArguments
@@ -295,7 +295,7 @@ Partial Public Class Packrun
 
     End Function
 
-    Public Function CostLinesExist(compareWithRow As DataRow) As Boolean
+    Public Function CostLinesExist(compareWithRow As DataRow) As Boolean Implements IOperationalCostClass.CostLinesExist
 
         ' Setup the filters to select the matching packdown costs
         '
@@ -330,7 +330,7 @@ Partial Public Class Packrun
         MyBase.SetDbTransaction(tran)
     End Sub
 
-    Public Function FetchCostCalculationData(keyId As List(Of Integer)) As DataTable
+    Public Function FetchCostCalculationData(keyId As List(Of Integer)) As DataTable Implements IOperationalCostClass.FetchCostCalculationData
 
         Dim sSql As String
 

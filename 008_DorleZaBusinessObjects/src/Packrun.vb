@@ -142,7 +142,7 @@ Partial Public Class Packrun
         End Select
     End Function
 
-    Public ReadOnly Property DisplayClassName() As String
+    Public ReadOnly Property DisplayClassName() As String Implements ICharacteristicType.DisplayClassName
         Get
             Return ClassNameToText
         End Get

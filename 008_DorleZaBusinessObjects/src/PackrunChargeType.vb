@@ -903,7 +903,7 @@ Public Class PackrunChargeType
     ''' The code field must be unique for this all live records (records where deleted_date <> Datenull).
     ''' </remarks>
     Public Function GetIdByCode(ByVal value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 
     Public Overrides Function GetFieldNames() As String()

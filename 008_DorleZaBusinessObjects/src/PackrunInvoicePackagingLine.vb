@@ -554,7 +554,7 @@ Public Class PackrunInvoicePackagingLine
 	End Sub
 
 	Public Shadows Function GetIdByCode(value As String) As Integer
-		Return GetIdByCode(Of Integer)(value)
+		Return MyBase.GetIdByCode(Of Integer)(value)
 	End Function
 
 	Public Overrides Function GetFieldNames() As String()

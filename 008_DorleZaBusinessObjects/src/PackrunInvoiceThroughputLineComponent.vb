@@ -649,7 +649,7 @@ Imports System.ComponentModel.DataAnnotations
                     ' from CreateForeignKeyConstraintErrorMessage. Every other exception gets
                     ' the generic delete message.
                     If TypeOf myException Is SqlClient.SqlException AndAlso CType(myException, SqlClient.SqlException).ErrorCode = -2146232060 Then
-                        Return New MethodResult(Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(myException.Message), myException)
+                        Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(myException.Message), myException)
                     End If
 
                     Return New MethodResult("Error Deleting 'Packrun Invoice Throughput Line Component' Record: " & myException.Message, myException)

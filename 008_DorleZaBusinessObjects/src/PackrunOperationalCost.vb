@@ -1,12 +1,15 @@
 Imports System.Data.Common
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
+Imports DorleZa.Interfaces
+Imports DorleZa.Interfaces.Structures
 
 ''' <summary>
 ''' An operational cost of a sundry cost type charged to a packrun.
 ''' </summary>
 Public Class PackrunOperationalCost
     Inherits TableBusinessClass
+    Implements ICharacteristicParent
 
     Public Const DISPLAY_FIELDNAME As String = "PackrunId"
     Public Const ClassNameToText As String = "Packrun Operational Cost"
@@ -136,6 +139,66 @@ Public Class PackrunOperationalCost
             .Columns.Add(New DataColumn("ConcurTimeStamp", GetType(Byte())))
         End With
     End Sub
+
+#End Region
+
+#Region " ICharacteristicParent implementation "
+
+    Public ReadOnly Property IdFieldName As String Implements ICharacteristicParent.IdFieldName
+        Get
+            Return PrimaryKeyFieldName
+        End Get
+    End Property
+
+    Public Function GetBusinessObject(ByVal objectId As Integer) As BaseBusinessClass Implements ICharacteristicParent.GetBusinessObject
+        Dim costLine As New PackrunOperationalCost(mSysArgs, mDbTransaction)
+        costLine.OpenRecord(objectId)
+        Return costLine
+    End Function
+
+    ''' <summary>
+    ''' The characteristics of one cost line that are still live after the given date.
+    ''' </summary>
+    Public Function GetCharacteristics(ByVal value As Integer, ByVal deleted As Date) As IEnumerable(Of ICharacteristicValue) Implements ICharacteristicParent.GetCharacteristics
+        Dim args As New OperationalCostCharacteristic.FilterArguments
+        args.CharacteristicParentId = CharacteristicParent.CharacteristicParentIndex.Packrun
+        args.UniqueParentId = value
+        args.DeletedDate(">") = deleted
+        Return New OperationalCostCharacteristic(mSysArgs, mDbTransaction).ListAsOperationalCostCharacteristicsWithProperties(args, New String() _
+            {OperationalCostCharacteristic.FieldNames.CharacteristicValue,
+             OperationalCostCharacteristic.FieldNames.CharacteristicTypeId,
+             OperationalCostCharacteristic.FieldNames.FromDate,
+             OperationalCostCharacteristic.FieldNames.ToDate})
+    End Function
+
+    ''' <summary>
+    ''' One cost line, or every line when objectId is zero or less.
+    ''' </summary>
+    Public Function ListAsDataTableById(ByVal objectId As Integer) As DataTable Implements ICharacteristicParent.ListAsDataTableById
+        If objectId > 0 Then Return ListAsDataTable(KeyFilterArguments(objectId))
+        Return ListAsDataTable()
+    End Function
+
+    Public Function ListAsDataTableByParentId(ByVal parentId As Integer) As DataTable Implements ICharacteristicParent.ListAsDataTableByParentId
+        Return ListAsDataTable(ParentFilterArguments("PackrunId", parentId))
+    End Function
+
+    ''' <summary>
+    ''' The distinct packruns of the given cost lines, read 1000 at a time; a failure comes back inside the ReturnValue.
+    ''' </summary>
+    Public Function FetchParentIds(ByVal costIds As IEnumerable(Of Integer)) As ReturnValue(Of IEnumerable(Of Integer)) Implements ICharacteristicParent.FetchParentIds
+        Try
+            Dim resultTable As New DataTable
+            For Each idBatch In costIds.InBatches(1000)
+                Dim args As New FilterArguments
+                args.AddParameter(TABLE_NAME, PrimaryKeyFieldName, DbType.Int32, idBatch.ToList, "IN")
+                resultTable.Merge(ListAsDataTable(args))
+            Next
+            Return New ReturnValue(Of IEnumerable(Of Integer))((From dr As DataRow In resultTable Select dr.NzInt("PackrunId")).Distinct)
+        Catch ex As Exception
+            Return New ReturnValue(Of IEnumerable(Of Integer))(New MethodResult(ex))
+        End Try
+    End Function
 
 #End Region
 

@@ -368,7 +368,7 @@ Public Class PackrunQcLotMarket
     End Sub
 
     Public Function GetIdByCode(ByVal value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 
     Overrides Function GetFieldNames() As String()

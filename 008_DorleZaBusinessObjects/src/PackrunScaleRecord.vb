@@ -356,7 +356,7 @@ Public Class PackrunScaleRecord
     End Sub
 
     Public Function GetIdByCode(ByVal value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 
     ''' <summary>

@@ -285,7 +285,7 @@ Partial Public Class Pallet
 	''' Column names come from the dictionary keys, bracket-quoted with ] doubled. Values are always
 	''' bound as parameters, and the statement runs on this object's current transaction.
 	''' </summary>
-	Public Function BulkUpdate(updateParameters As Dictionary(Of String, Object), args As IFilterArguments) As IMethodResult
+	Public Function BulkUpdate(updateParameters As Dictionary(Of String, Object), args As IFilterArguments) As IMethodResult Implements IBulkTransactionClass.BulkUpdate
 
 		Try
 

@@ -9,6 +9,11 @@ Partial Public Class Pallet
     Inherits BaseBusinessClass
     Implements IBulkTransactionClass
 
+    ''' <summary>
+    ''' The key of no related record: a lazy property given it returns a blank new record.
+    ''' </summary>
+    Private Const NEW_RECORD_ID As Integer = -1
+
 
 #Region " Member variables "
 
@@ -40,7 +45,7 @@ Partial Public Class Pallet
             ' its ID no longer matches SourcePalletId, so changing the key is enough to get
             ' the matching record on the next read.
             If _sourcePallet Is Nothing Then _
-                _sourcePallet = CType(RadMethod.CreateNewBusinessClass(NameOf(Pallet)), Pallet)
+                _sourcePallet = New Pallet(mSysArgs, mDbTransaction)
 
             With _sourcePallet
 
@@ -51,7 +56,7 @@ Partial Public Class Pallet
                         .AddNew()
                     Else
                         Dim myResult = .OpenRecord(SourcePalletId)
-                        If myResult.Result <> MethodResultValues.Success Then
+                        If myResult.Result <> MethodResultStatus.Success Then
 
                             ' The cache is cleared before throwing, so the next read starts
                             ' from a fresh instance. The With block holds its own reference,
@@ -106,7 +111,7 @@ Partial Public Class Pallet
             ' Same caching and reopen rule as SourcePallet, keyed on HarvestEventId. A failed
             ' open clears the cache and throws.
             If _harvestEvent Is Nothing Then _
-                _harvestEvent = CType(RadMethod.CreateNewBusinessClass(NameOf(HarvestEvent)), HarvestEvent)
+                _harvestEvent = New HarvestEvent(mSysArgs, mDbTransaction)
 
             With _harvestEvent
 
@@ -115,7 +120,7 @@ Partial Public Class Pallet
                         .AddNew()
                     Else
                         Dim myResult = .OpenRecord(HarvestEventId)
-                        If myResult.Result <> MethodResultValues.Success Then
+                        If myResult.Result <> MethodResultStatus.Success Then
 
                             _harvestEvent = Nothing
                             Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & myResult.ErrorMessage)
@@ -150,7 +155,7 @@ Partial Public Class Pallet
 
             ' Same caching and reopen rule, keyed on AllocatedPackrunId.
             If _allocatedPackrun Is Nothing Then _
-                _allocatedPackrun = CType(RadMethod.CreateNewBusinessClass(NameOf(Packrun)), Packrun)
+                _allocatedPackrun = New Packrun(mSysArgs, mDbTransaction)
 
             With _allocatedPackrun
 
@@ -159,7 +164,7 @@ Partial Public Class Pallet
                         .AddNew()
                     Else
                         Dim myResult = .OpenRecord(AllocatedPackrunId)
-                        If myResult.Result <> MethodResultValues.Success Then
+                        If myResult.Result <> MethodResultStatus.Success Then
 
                             _allocatedPackrun = Nothing
                             Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & myResult.ErrorMessage)
@@ -195,7 +200,7 @@ Partial Public Class Pallet
 
             ' Same caching and reopen rule, keyed on StorageTypeId.
             If _storageType Is Nothing Then _
-                _storageType = CType(RadMethod.CreateNewBusinessClass(NameOf(StorageType)), StorageType)
+                _storageType = New StorageType(mSysArgs, mDbTransaction)
 
             With _storageType
 
@@ -204,7 +209,7 @@ Partial Public Class Pallet
                         .AddNew()
                     Else
                         Dim myResult = .OpenRecord(StorageTypeId)
-                        If myResult.Result <> MethodResultValues.Success Then
+                        If myResult.Result <> MethodResultStatus.Success Then
 
                             _storageType = Nothing
                             Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & myResult.ErrorMessage)
@@ -240,7 +245,7 @@ Partial Public Class Pallet
 
             ' Same caching and reopen rule, keyed on PickTypeId.
             If _pickType Is Nothing Then _
-                _pickType = CType(RadMethod.CreateNewBusinessClass(NameOf(PickType)), PickType)
+                _pickType = New PickType(mSysArgs, mDbTransaction)
 
             With _pickType
 
@@ -249,7 +254,7 @@ Partial Public Class Pallet
                         .AddNew()
                     Else
                         Dim myResult = .OpenRecord(PickTypeId)
-                        If myResult.Result <> MethodResultValues.Success Then
+                        If myResult.Result <> MethodResultStatus.Success Then
 
                             _pickType = Nothing
                             Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & myResult.ErrorMessage)
@@ -317,7 +322,7 @@ Partial Public Class Pallet
             ' CalculateLocation can set this id to -1, the next read tries to open record -1
             ' unless that value equals NEW_RECORD_ID.
             If _locationColumn Is Nothing Then _
-                _locationColumn = CType(RadMethod.CreateNewBusinessClass(NameOf(LocationColumn)), LocationColumn)
+                _locationColumn = New LocationColumn(mSysArgs, mDbTransaction)
 
             With _locationColumn
 
@@ -326,7 +331,7 @@ Partial Public Class Pallet
                         .AddNew()
                     Else
                         Dim myResult = .OpenRecord(LocationColumnId)
-                        If myResult.Result <> MethodResultValues.Success Then
+                        If myResult.Result <> MethodResultStatus.Success Then
 
                             _locationColumn = Nothing
                             Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & myResult.ErrorMessage)
@@ -361,7 +366,7 @@ Partial Public Class Pallet
 
             ' Same caching and reopen rule, keyed on LocationHeightId.
             If _locationHeight Is Nothing Then _
-                _locationHeight = CType(RadMethod.CreateNewBusinessClass(NameOf(LocationHeight)), LocationHeight)
+                _locationHeight = New LocationHeight(mSysArgs, mDbTransaction)
 
             With _locationHeight
 
@@ -370,7 +375,7 @@ Partial Public Class Pallet
                         .AddNew()
                     Else
                         Dim myResult = .OpenRecord(LocationHeightId)
-                        If myResult.Result <> MethodResultValues.Success Then
+                        If myResult.Result <> MethodResultStatus.Success Then
 
                             _locationHeight = Nothing
                             Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & myResult.ErrorMessage)
@@ -405,7 +410,7 @@ Partial Public Class Pallet
 
             ' Same caching and reopen rule, keyed on LocationRoomAreaId.
             If _locationRoomArea Is Nothing Then _
-                _locationRoomArea = CType(RadMethod.CreateNewBusinessClass(NameOf(LocationRoomArea)), LocationRoomArea)
+                _locationRoomArea = New LocationRoomArea(mSysArgs, mDbTransaction)
 
             With _locationRoomArea
 
@@ -414,7 +419,7 @@ Partial Public Class Pallet
                         .AddNew()
                     Else
                         Dim myResult = .OpenRecord(LocationRoomAreaId)
-                        If myResult.Result <> MethodResultValues.Success Then
+                        If myResult.Result <> MethodResultStatus.Success Then
 
                             _locationRoomArea = Nothing
                             Throw New ApplicationException("Unable to open " & .ClassNameAsWords & " record. " & myResult.ErrorMessage)

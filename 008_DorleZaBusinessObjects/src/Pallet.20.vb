@@ -327,7 +327,7 @@ Partial Public Class Pallet
                             Dim packrunTypeRecord = New PackrunType(mSysArgs)
                             Dim palletRecord = New Pallet(mSysArgs)
                             Dim typeArgs As New PackrunType.FilterArguments()
-                            typeArgs("=") = packrunTypeId
+                            typeArgs.Id("=") = packrunTypeId
                             packrunTypeRecord.OpenRecordByFilterArguments(typeArgs)
                             Dim palletArgs As New Pallet.FilterArguments()
                             palletArgs.Id("=") = CInt(ID)
@@ -339,7 +339,7 @@ Partial Public Class Pallet
                             Dim packrunTypeRecord = New PackrunType(mSysArgs)
                             Dim palletRecord = New Pallet(mSysArgs)
                             Dim typeArgs As New PackrunType.FilterArguments()
-                            typeArgs("=") = packrunTypeId
+                            typeArgs.Id("=") = packrunTypeId
                             packrunTypeRecord.OpenRecordByFilterArguments(typeArgs)
                             Dim palletArgs As New Pallet.FilterArguments()
                             palletArgs.Id("=") = CInt(ID)

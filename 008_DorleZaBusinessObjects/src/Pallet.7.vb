@@ -38,7 +38,7 @@ Partial Public Class Pallet
     <RadPropertyKey("[dbo].[Pallet]", "PalletNumber")>
     <StringLength(8)>
     <Required(ErrorMessage:="Number Is required")>
-    Public Property LookupField() As String
+    Public Property LookupField() As String Implements IBulkTransactionClass.LookupField
         Get
             Return CType(Me.mDataRow(DISPLAY_FIELDNAME), String)
         End Get
@@ -197,7 +197,7 @@ Partial Public Class Pallet
             End If
 
             Dim transManager As New TransactionManager(Me.mSysArgs, tran)
-            Dim transHead As TransHeader = transManager.CreateTransHeader(TransTypeIndex.PalletsRework, "")
+            Dim transHead As TransHeader = transManager.CreateTransHeader(DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.PalletsRework, "")
 
             For Each palletId In palletIds
                 Dim currPallet As New Pallet(Me.mSysArgs, tran)
@@ -598,7 +598,7 @@ Partial Public Class Pallet
 
             Dim success2 As Boolean = DispatchPallets(errMsg,
                 pallets.Select(Function(p) CInt(p.ID)),
-                CInt(transferDespatch.ID), TransTypeIndex.AutoPalletTransferDespatch,
+                CInt(transferDespatch.ID), DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.AutoPalletTransferDespatch,
                 ProductSizingScanningModeIndex.OneShot, False, validator, trans, False, True, Nothing, False, deviceName)
 
             LogAutoTransferMessage("DispatchPallets " & errMsg, success2, MethodBase.GetCurrentMethod.Name)

@@ -162,7 +162,7 @@ Partial Public Class Pallet
 	''' Broadcast update, insert and delete events for ths class.
 	''' </summary>
 	''' <returns>True</returns>
-	Public ReadOnly Property BroadcastClass As Boolean
+	Public ReadOnly Property BroadcastClass As Boolean Implements DorleZa.Interfaces.IBulkTransactionClass.BroadcastClass
 		Get
 			Return True
 		End Get
@@ -193,7 +193,7 @@ Partial Public Class Pallet
 	''' Return a datatable with the correct column structure to do a BulkInsert into table Pallet. Use this function as it removes unneeded columns.
 	''' </summary>
 	''' <returns>A DataTable with the correct structure for this table</returns>
-    Public Function GetDataTableForBulkInsert() As System.Data.DataTable
+    Public Function GetDataTableForBulkInsert() As System.Data.DataTable Implements DorleZa.Interfaces.IBulkTransactionClass.GetDataTableForBulkInsert
         ' Clone copies the columns without any rows. ConcurTimeStamp and CreatedDateTime are
         ' dropped, so the bulk insert supplies no values for them. Remove throws ArgumentException
         ' if either column is ever renamed or left out of the row.

@@ -81,7 +81,7 @@ Imports DorleZa.Interfaces
         End Select
 
     End Function
-    Public Property SkipUniquenessValidation As Boolean Implements IBulkTransactionClass.SkipUniquenessValidation
+    Public Property SkipUniquenessValidation As Boolean
         Get
             Return _SkipUniquenessValidation
         End Get
@@ -123,7 +123,7 @@ Imports DorleZa.Interfaces
     End Function
 
 
-    Public Overloads ReadOnly Property BroadcastClass As Boolean
+    Public Overloads ReadOnly Property BroadcastClass As Boolean Implements IBulkTransactionClass.BroadcastClass
         Get
             Return True
         End Get

@@ -87,7 +87,7 @@ Partial Public Class PalletLineStoredCost
 
 
 
-    Public Property SkipUniquenessValidation As Boolean Implements IBulkTransactionClass.SkipUniquenessValidation
+    Public Property SkipUniquenessValidation As Boolean
         Get
             Return _SkipUniquenessValidation
         End Get
@@ -110,7 +110,9 @@ Partial Public Class PalletLineStoredCost
         Return MyBase.GetPropertyValue(propertyName, CType(defaultValue, Object))
     End Function
 
-    Public ReadOnly Property BroadcastClass As Boolean Implements IGenericUI.BroadcastClass
+    Public Property LookupField As String Implements IBulkTransactionClass.LookupField
+
+    Public ReadOnly Property BroadcastClass As Boolean Implements IBulkTransactionClass.BroadcastClass
         Get
             Return True
         End Get
@@ -226,19 +228,19 @@ Partial Public Class PalletLineStoredCost
         End Get
     End Property
 
-    Public Overrides ReadOnly Property FindMember As String Implements IGenericUI.FindMember
+    Public Overrides ReadOnly Property FindMember As String
         Get
             Return DISPLAY_FIELDNAME
         End Get
     End Property
 
-    Public Overrides ReadOnly Property ValueMember As String Implements IGenericUI.ValueMember
+    Public Overrides ReadOnly Property ValueMember As String
         Get
             Return "PalletLineStoredCostId"
         End Get
     End Property
 
-    Public Overrides ReadOnly Property DisplayMember As String Implements IGenericUI.DisplayMember
+    Public Overrides ReadOnly Property DisplayMember As String
         Get
             Return DISPLAY_FIELDNAME
         End Get

@@ -1598,7 +1598,7 @@ Imports System.Text
         Dim filterargs As New vw_PalletIndicators.FilterArguments
         ' This assigns through the default member of vw_PalletIndicators.FilterArguments with
         ' an "=" operator.
-        filterargs("=") = palId
+        filterargs.Id("=") = palId
         Return New vw_PalletIndicators(mSysArgs, Nothing).ListAsDataTable(filterargs)
     End Function
 
@@ -1617,7 +1617,7 @@ Imports System.Text
 ", dbo.vw_PalletIndicators.PalletIndicatorTypeDescription" &
 " FROM dbo.vw_PalletIndicators"
         Dim filterArgs As New vw_PalletIndicators.FilterArguments
-        filterArgs("=") = palId
+        filterArgs.Id("=") = palId
         whereSQL = Torvovia.Core.Data.CreateWhereFromArrayList(filterArgs)
         ' Rows are ordered by indicator type code, so the enquiry shows one line per type in a
         ' fixed order.

@@ -462,7 +462,7 @@ Imports DorleZa.Interfaces
         End Get
     End Property
 
-    Public Overrides Property ID() As Object
+    Public Overrides Property ID() As Object Implements IFileImportObjectValidator.ID
         Get
             ' A DBNull key reads as 0, which OpenRecord and DeleteRecord treat as not specified.
             If IsDBNull(mDataRow("PalletTypeID")) Then

@@ -503,7 +503,7 @@ Public Class PalletiseMode
     End Sub
 
     Function GetIdByCode(ByVal value As String) As Integer
-        Return CType(GetIdByCode(Of Integer)(value), Integer)
+        Return CType(MyBase.GetIdByCode(Of Integer)(value), Integer)
     End Function
 
     ''' <summary>

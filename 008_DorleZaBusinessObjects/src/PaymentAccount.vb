@@ -1805,7 +1805,7 @@ Partial Public Class PaymentAccount
 
     End Function
 
-    Public Function ListAsDataTableById(ByVal objectId As Integer) As System.Data.DataTable
+    Public Function ListAsDataTableById(ByVal objectId As Integer) As System.Data.DataTable Implements DorleZa.Interfaces.ICharacteristicParent.ListAsDataTableById
 
         Dim filterArgs As New FilterArguments
         ' Any id of 0 or below lists every row that passes the default DeletedDate condition
@@ -1820,6 +1820,13 @@ Partial Public Class PaymentAccount
 
     Public Overloads Function ListAsDataTableByParentId(ByVal parentId As Integer) As System.Data.DataTable Implements DorleZa.Interfaces.ICharacteristicParent.ListAsDataTableByParentId
         Return Me.ListAsDataTableById(parentId)
+    End Function
+
+    ''' <summary>
+    ''' A payment account is its own parent, so the parents are the given ids, distinct.
+    ''' </summary>
+    Public Function FetchParentIds(ByVal costIds As IEnumerable(Of Integer)) As DorleZa.Interfaces.Structures.ReturnValue(Of IEnumerable(Of Integer)) Implements DorleZa.Interfaces.ICharacteristicParent.FetchParentIds
+        Return New DorleZa.Interfaces.Structures.ReturnValue(Of IEnumerable(Of Integer))(costIds.Distinct)
     End Function
 
     Public ReadOnly Property IdFieldName As String Implements DorleZa.Interfaces.ICharacteristicParent.IdFieldName

@@ -369,7 +369,7 @@ Public Class PaymentAccountOperationalCost
     End Sub
 
     Public Function GetIdByCode(ByVal value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 
     Public Overrides Function GetFieldNames() As String()
@@ -1620,7 +1620,7 @@ Public Class PaymentAccountOperationalCost
     ''' In the characteristic-parent interface, the parent of an operational cost is its payment
     ''' account.
     ''' </summary>
-    Public Property ParentId As Integer Implements ICharacteristicParent.ParentId
+    Public Property ParentId As Integer
         Get
             Return PaymentAccountId
         End Get
@@ -1638,7 +1638,7 @@ Public Class PaymentAccountOperationalCost
     ''' </summary>
     ''' <param name="costIds"></param>
     ''' <remarks></remarks>
-    Public Function FetchParentIds(costIds As IEnumerable(Of Integer)) As ReturnValue(Of IEnumerable(Of Integer))
+    Public Function FetchParentIds(costIds As IEnumerable(Of Integer)) As ReturnValue(Of IEnumerable(Of Integer)) Implements ICharacteristicParent.FetchParentIds
 
         Try
             Dim costRecords As New DataTable
@@ -1727,7 +1727,7 @@ Public Class PaymentAccountOperationalCost
     ''' <param name="objectId"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function ListAsDataTableById(objectId As Integer) As DataTable
+    Public Function ListAsDataTableById(objectId As Integer) As DataTable Implements ICharacteristicParent.ListAsDataTableById
         ' For objectId of 0 or less, the filter Id <> -1 matches every record whose id is not
         ' -1.
         Dim filterArgs As New FilterArguments()

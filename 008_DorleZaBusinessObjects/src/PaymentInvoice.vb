@@ -1317,8 +1317,8 @@ End Function
            Dim sql As String = "SELECT  PaymentInvoiceId, PaymentPoolId, SupplierId, InvoiceNumber, InvoiceDate, DeletedDate, CreatedDateTime, ConcurTimeStamp, SupplierModuleId, PackrunId, Exported, AdditionalNote, Emailed, ExportedToBanking, ExportedFile, ExportedTime, PaymentAccountPaymentId, PaymentAccountId, PaymentAdviceEmailed FROM [dbo].[PaymentInvoice]"
            Dim OrderBySql As String = String.Empty
            Dim dt As DataTable
-           Using cmd As Common.DbCommand = Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, sql, OrderBySql)
-               dt = Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, cmd)
+           Using cmd As Common.DbCommand = Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, sql, OrderBySql)
+               dt = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, cmd)
            End Using
            For Each row As DataRow In dt.Rows
                Dim obj As New PaymentInvoice(mSysArgs, mDbTransaction)
@@ -1357,9 +1357,9 @@ End Function
 			Case Else
 				Throw New NotImplementedException("filterArgs.OptionalStringArgument not supported.")
 		End Select
-           Dim whereSql As String = Core.Data.CreateWhereFromArrayList(filterArgs)
-           Using cmd As System.Data.Common.DbCommand = Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, selectSql, whereSql, orderBySql, filterOption)
-               result = Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, cmd)
+           Dim whereSql As String = Torvovia.Core.Data.CreateWhereFromArrayList(filterArgs)
+           Using cmd As System.Data.Common.DbCommand = Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, selectSql, whereSql, orderBySql, filterOption)
+               result = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, cmd)
            End Using
            Return result
        End Function
@@ -1383,7 +1383,7 @@ End Function
 			Case Else
                    Throw New NotImplementedException("filterArgs.OptionalStringArgument not supported.")
            End Select
-           Dim whereSql As String = Core.Data.CreateWhereFromArrayList(filterArgs)
+           Dim whereSql As String = Torvovia.Core.Data.CreateWhereFromArrayList(filterArgs)
            Return FetchListForComboControl(filterArgs, selectSql, whereSql, orderBySql, filterOption)
        End Function
 
@@ -1393,7 +1393,7 @@ End Function
 	Public Overridable Function FetchListTestUnique(datTable As DataTable, row As DataRow) As Boolean
 		Dim displayMembers as string() = New String() {DISPLAY_FIELDNAME}
 		displayMembers = Me.GetMappedFieldNames(displayMembers)
-		Return Core.Data.IsRecordUniqueInDataTable(datTable, row, displayMembers)
+		Return Torvovia.Core.Data.IsRecordUniqueInDataTable(datTable, row, displayMembers)
 	End Function
 
        Public Overrides Function FetchList(filterArgs As IFilterArguments) As Object
@@ -1415,7 +1415,7 @@ End Function
                Case Else
                    Throw New NotImplementedException("filterArgs.OptionalStringArgument not supported.")
            End Select
-           Dim whereSql As String = Core.Data.CreateWhereFromArrayList(filterArgs)
+           Dim whereSql As String = Torvovia.Core.Data.CreateWhereFromArrayList(filterArgs)
            Return FetchList(filterArgs, selectSql, whereSql, orderBySql, selectJoinSql)
        End Function
 
@@ -1469,8 +1469,8 @@ End Function
            Dim sql As String = "SELECT  PaymentInvoiceId, PaymentPoolId, SupplierId, InvoiceNumber, InvoiceDate, DeletedDate, CreatedDateTime, ConcurTimeStamp, SupplierModuleId, PackrunId, Exported, AdditionalNote, Emailed, ExportedToBanking, ExportedFile, ExportedTime, PaymentAccountPaymentId, PaymentAccountId, PaymentAdviceEmailed FROM [dbo].[PaymentInvoice]"
 		Dim OrderBySql As String = String.Empty
 		Dim dt As DataTable
-		Using cmd As Common.DbCommand = Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, sql, OrderBySql)
-			dt = Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, cmd)
+		Using cmd As Common.DbCommand = Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, sql, OrderBySql)
+			dt = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, cmd)
 		End Using
 		For Each row As DataRow In dt.Rows
 			Dim obj As New PaymentInvoice(mSysArgs, mDbTransaction)
@@ -1782,12 +1782,12 @@ Return "SELECT  PaymentInvoiceId, PaymentPoolId, SupplierId, InvoiceNumber, Invo
 
 	Public Overrides Property RecordData As System.Collections.Generic.Dictionary(Of Object, Object)
 		Get
-			Return Core.Data.DataRowToRecordData(mDataRow)
+			Return Torvovia.Core.Data.DataRowToRecordData(mDataRow)
 		End Get
 		Set(value As System.Collections.Generic.Dictionary(Of Object, Object))
 			' Builds a row first when data arrives before any record was created or opened.
 			If mDataRow Is Nothing Then NewData()
-			Core.Data.RecordDataToDataRow(value, mDataRow)
+			Torvovia.Core.Data.RecordDataToDataRow(value, mDataRow)
 			OldId = Me.ID
 			' A loaded row with key 0 counts as new, so the next save inserts it. OldId takes
 			' the loaded key for the update's WHERE.

@@ -566,9 +566,9 @@ Public Class PaymentMethod
         Dim action As zalbeRexAction
 
         If mbIsNew Then
-            action = zalbeRexAction.Add
+            action = IObjectEvents.zalbeRexAction.Add
         Else
-            action = zalbeRexAction.Update
+            action = IObjectEvents.zalbeRexAction.Update
         End If
 
         ' Windows and web clients hand the whole save to the remote data provider. Local
@@ -986,7 +986,7 @@ Public Class PaymentMethod
             Case ISystemArguments.ClientTypeIndex.WindowsClient, ISystemArguments.ClientTypeIndex.WebClient
                 Dim myReturnValue As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myReturnValue.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
                     myReturnValue.Result = MethodResultStatus.Successful
                 Else
                     myReturnValue.Result = MethodResultStatus.Failed
@@ -1038,7 +1038,7 @@ Public Class PaymentMethod
 
                     ' The local path broadcasts the passed value, while the remote path above
                     ' broadcasts ID.
-                    If broadCastEvents Then Broadcast(zalbeRexAction.Delete, value)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 
                     Return New MethodResult(MethodResultStatus.Successful)
 

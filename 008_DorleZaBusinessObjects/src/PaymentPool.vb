@@ -2702,7 +2702,7 @@ Public Class PaymentPool
     Return datTable
   End Function
 
-  Public Function CostLinesExist(compareWithRow As DataRow) As Boolean
+  Public Function CostLinesExist(compareWithRow As DataRow) As Boolean Implements IOperationalCostClass.CostLinesExist
     Dim filterArgs As PaymentPoolSundryCostType.FilterArguments = New PaymentPoolSundryCostType.FilterArguments
     filterArgs.PaymentPoolId("=") = Me.ID
     For Each stuple As Tuple(Of DataColumn, Object) In Util.ZipColumnsAndValues(compareWithRow)

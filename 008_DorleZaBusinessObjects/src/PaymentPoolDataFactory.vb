@@ -1,3 +1,4 @@
+Imports Torvovia.Core
 Public Class PaymentPoolDataFactory
 
     ''' <summary>

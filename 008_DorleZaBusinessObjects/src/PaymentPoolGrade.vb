@@ -1307,7 +1307,7 @@ Public Class PaymentPoolGrade
         End Set
     End Property
 
-    Public Property PaymentPoolId() As Integer Implements IPaymentPoolAttribute.PoolId
+    Public Property PaymentPoolId() As Integer
         Get
             Return CType(mDataRow(PaymentPoolGrade.DISPLAY_FIELDNAME), System.Int32)
         End Get
@@ -1330,7 +1330,7 @@ Public Class PaymentPoolGrade
         Return SaveRecord()
     End Function
 
-    Public Function EnforceDeleteRecordsByPaymentPoolId(poolId As Integer) As IMethodResult Implements IPaymentPoolAttribute.EnforceDeleteRecordsByPolId
+    Public Function EnforceDeleteRecordsByPaymentPoolId(poolId As Integer) As IMethodResult Implements IPaymentPoolAttribute.EnforceDeleteRecordsByPaymentPoolId
         ' Must be set before the call because GetDeleteFilterArguments reads it. It stays set
         ' on this instance afterwards.
         EnforceDelete = True

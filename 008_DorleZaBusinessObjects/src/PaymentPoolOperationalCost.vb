@@ -1560,7 +1560,7 @@ Public Class PaymentPoolOperationalCost
 
 #Region " Costing Methods "
 
-    Public Property ParentId() As Integer Implements ICharacteristicParent.ParentId
+    Public Property ParentId() As Integer
         Get
             ' The characteristic parent id is this record's PaymentPoolId; setting ParentId
             ' changes the pool.
@@ -1572,7 +1572,7 @@ Public Class PaymentPoolOperationalCost
 
     End Property
 
-    Public Function FetchParentIds(costIds As IEnumerable(Of Integer)) As ReturnValue(Of IEnumerable(Of Integer))
+    Public Function FetchParentIds(costIds As IEnumerable(Of Integer)) As ReturnValue(Of IEnumerable(Of Integer)) Implements ICharacteristicParent.FetchParentIds
         Try
             Dim returnResult As DataTable = New DataTable()
             ' Ids are queried in batches from InBatches(1000) rather than in one IN list, and the
@@ -1591,7 +1591,7 @@ Public Class PaymentPoolOperationalCost
         End Try
     End Function
 
-    Public Function GetBusinessObject(objectId As Integer) As BaseBusinessClass
+    Public Function GetBusinessObject(objectId As Integer) As BaseBusinessClass Implements ICharacteristicParent.GetBusinessObject
 
 
         Dim record As New PaymentPoolOperationalCost(mSysArgs, mDbTransaction)
@@ -1611,7 +1611,7 @@ Public Class PaymentPoolOperationalCost
 
     End Function
 
-    Public Function ListAsDataTableById(objectId As Integer) As DataTable
+    Public Function ListAsDataTableById(objectId As Integer) As DataTable Implements ICharacteristicParent.ListAsDataTableById
 
         Dim datFilterArgs As New PaymentPoolOperationalCost.FilterArguments
         ' Zero or a negative objectId lists every row whose id is not -1, instead of filtering on
@@ -1624,11 +1624,11 @@ Public Class PaymentPoolOperationalCost
         Return ListAsDataTable(datFilterArgs)
     End Function
 
-    Public Function ListAsDataTableByParentId(parentId As Integer) As DataTable
+    Public Function ListAsDataTableByParentId(parentId As Integer) As DataTable Implements ICharacteristicParent.ListAsDataTableByParentId
         Return ListAsDataTableById(parentId)
     End Function
 
-    Public ReadOnly Property IdFieldName() As String
+    Public ReadOnly Property IdFieldName() As String Implements ICharacteristicParent.IdFieldName
         Get
             Return FieldNames.PaymentPoolOperationalCostId
         End Get

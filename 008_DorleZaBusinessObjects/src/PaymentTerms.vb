@@ -233,7 +233,7 @@ Public Class PaymentTerms
     End Property
 
     <Browsable(False)> _
-  Public Overrides Property ID() As Object
+  Public Overrides Property ID() As Object Implements Interfaces.IFileImportObjectValidator.ID
         Get
 
             If IsDBNull(mDataRow("PaymentTermsId")) Then

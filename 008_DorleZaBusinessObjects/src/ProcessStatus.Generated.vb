@@ -237,7 +237,7 @@ Partial Public Class ProcessStatus
   End Sub
 
   Public Function GetIdByCode(ByVal value As String) As Integer
-    Return GetIdByCode(Of Integer)(value)
+    Return MyBase.GetIdByCode(Of Integer)(value)
   End Function
 
 

@@ -427,7 +427,7 @@ Imports DorleZa.Interfaces
 		Return Produce.FieldNames.ToArray()
 	End Function
 
-	Public Overrides Function OpenRecord(ByVal value As Object) As IMethodResult
+	Public Overrides Function OpenRecord(ByVal value As Object) As IMethodResult Implements ICharacteristicType.OpenRecord
 		' CInt(Nothing) is 0 in VB, so Nothing is also rejected here without querying.
 		If CInt(value) = 0 Then
 			Return New MethodResult(IMethodResult.MethodResultStatus.RequiredFieldError, "Unable to open record where Id has not been specified.")
@@ -1666,13 +1666,13 @@ Imports DorleZa.Interfaces
 #End Region		' Datatable Init
 
 #Region " Object properties get / set functions "
-	Public ReadOnly Property DisplayClassName() As String Implements IFileImportObjectValidator.DisplayClassName
+	Public ReadOnly Property DisplayClassName() As String Implements ICharacteristicType.DisplayClassName
 		Get
 			Return ClassNameToText
 		End Get
 	End Property
 
-	Public Overrides Property ID() As Object
+	Public Overrides Property ID() As Object Implements IFileImportObjectValidator.ID
 		Get
 			' A DBNull key reads as 0, the same value that OpenRecord and DeleteRecord reject
 			' as unspecified.
@@ -1967,19 +1967,19 @@ Imports DorleZa.Interfaces
 		End Set
 	End Property
 
-	Public Overrides ReadOnly Property FindMember() As String
+	Public Overrides ReadOnly Property FindMember() As String Implements ICharacteristicType.FindMember
 		Get
 			Return "LabelCode"
 		End Get
 	End Property
 
-	Public Overrides ReadOnly Property PrimaryKeyFieldName() As String
+	Public Overrides ReadOnly Property PrimaryKeyFieldName() As String Implements ICharacteristicType.PrimaryKeyId
 		Get
 			Return "ProduceId"
 		End Get
 	End Property
 
-	Public Overrides ReadOnly Property TableName() As String
+	Public Overrides ReadOnly Property TableName() As String Implements ICharacteristicType.TableName
 		Get
 			Return TABLE_NAME
 		End Get
@@ -2001,7 +2001,7 @@ Imports DorleZa.Interfaces
 	<RadPropertyKey("[dbo].[Produce]", "ProduceDescription")>
 	<StringLength(50)>
 	<Required(ErrorMessage:="Description is required")>
-	Public Property DescriptionField() As String
+	Public Property DescriptionField() As String Implements ICharacteristicType.DescriptionField
 		Get
 			Return CType(mDataRow("ProduceDescription"), String)
 		End Get
@@ -2016,7 +2016,7 @@ Imports DorleZa.Interfaces
 
 	Public Const ClassNameToText As String = "Produce"
 
-	Public Overrides Function FetchListForComboControl() As DataTable
+	Public Overrides Function FetchListForComboControl() As DataTable Implements ICharacteristicType.FetchListForComboControl
 		Return FetchListForComboControl(New Produce.FilterArguments)
 	End Function
 

@@ -395,7 +395,7 @@ Where Product.ConcurTimeStamp > @bin
 #Region " Properties "
 
 
-    Public Property ExternalProductCode() As String
+    Public Property ExternalProductCode() As String Implements IAllocationProduct.ExternalProductCode
         Get
             Return mDataRow("ExternalProductCode")
         End Get

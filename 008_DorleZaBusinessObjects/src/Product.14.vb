@@ -318,7 +318,7 @@ Partial Public Class Product
 #Region "Properties"
 
   <DataMember()>
-  Public Property Weight() As Decimal
+  Public Property Weight() As Decimal Implements IAllocationProduct.Weight
     Get
       ' A DBNull Weight throws InvalidCastException on read, because the value cannot convert to
       ' Decimal.
@@ -447,7 +447,7 @@ Partial Public Class Product
   ''' These getters convert the row value directly, so reading a column that holds DBNull throws
   ''' InvalidCastException.
   ''' </summary>
-  Public Property ProductSizeId As Integer
+  Public Property ProductSizeId As Integer Implements IAllocationProduct.ProductSizeId
     Get
       ProductSizeId = mDataRow.Item("ProductSizeId")
     End Get
@@ -456,7 +456,7 @@ Partial Public Class Product
     End Set
   End Property
 
-  Public Overrides Property ID As Object
+  Public Overrides Property ID As Object Implements IAllocationProduct.ID, IFileImportObjectValidator.ID
     Get
       ' A row with no ProductId reads as 0, not DBNull. Setting Nothing or DBNull clears the
       ' column.
@@ -475,7 +475,7 @@ Partial Public Class Product
     End Set
   End Property
 
-  Public Property VarietyId As Integer
+  Public Property VarietyId As Integer Implements IAllocationProduct.VarietyId
     Get
       VarietyId = mDataRow.Item("VarietyId")
     End Get
@@ -484,7 +484,7 @@ Partial Public Class Product
     End Set
   End Property
 
-  Public Property GradeId As Integer
+  Public Property GradeId As Integer Implements IAllocationProduct.GradeId
     Get
       Return mDataRow.Item("GradeId")
     End Get
@@ -493,7 +493,7 @@ Partial Public Class Product
     End Set
   End Property
 
-  Public Property HandlingUnitId As Integer
+  Public Property HandlingUnitId As Integer Implements IAllocationProduct.HandlingUnitId
     Get
       Return mDataRow.Item("HandlingUnitId")
     End Get
@@ -502,7 +502,7 @@ Partial Public Class Product
     End Set
   End Property
 
-  Public Property PackTypeId As Integer
+  Public Property PackTypeId As Integer Implements IAllocationProduct.PackTypeId
     Get
       Return mDataRow.Item("PackTypeId")
     End Get
@@ -511,7 +511,7 @@ Partial Public Class Product
     End Set
   End Property
 
-  Public Property ProductColourId As Integer
+  Public Property ProductColourId As Integer Implements IAllocationProduct.ProductColourId
     Get
       Return mDataRow.Item("ProductColourId")
     End Get
@@ -520,7 +520,7 @@ Partial Public Class Product
     End Set
   End Property
 
-  Public Property ProductGroupId As Integer
+  Public Property ProductGroupId As Integer Implements IAllocationProduct.ProductGroupId
     Get
       Return mDataRow.Item("ProductGroupID")
     End Get
@@ -529,7 +529,7 @@ Partial Public Class Product
     End Set
   End Property
 
-  Public Property OrderSizeId As Integer
+  Public Property OrderSizeId As Integer Implements IAllocationProduct.OrderSizeId
     Get
       Return mDataRow.Item("OrderSizeID")
     End Get
@@ -538,7 +538,7 @@ Partial Public Class Product
     End Set
   End Property
 
-  Public Property OrderVarietyId As Integer
+  Public Property OrderVarietyId As Integer Implements IAllocationProduct.OrderVarietyId
     Get
       Return mDataRow.Item("OrderVarietyId")
     End Get
@@ -552,7 +552,7 @@ Partial Public Class Product
   ''' </summary>
   ''' <value>Integer</value>
   ''' <returns>BrandId</returns>
-  Public Property BrandId As Integer
+  Public Property BrandId As Integer Implements IAllocationProduct.BrandId
     Get
       Return mDataRow.Item("BrandID")
     End Get

@@ -433,7 +433,7 @@ Public Class ProductCodeAttributeType
 
 		Public Function GetIdByCode(ByVal value As String) As Integer
 
-				Return GetIdByCode(Of Integer)(value)
+				Return MyBase.GetIdByCode(Of Integer)(value)
 
 		End Function
 

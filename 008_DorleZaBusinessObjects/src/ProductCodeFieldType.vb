@@ -476,7 +476,7 @@ Public Class ProductCodeFieldType
     ''' <returns>Corresponding Product Code Field Type ID</returns>
     ''' <remarks></remarks>
     Public Function GetIdByCode(value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 
     ''' <summary>

@@ -246,7 +246,7 @@ Public Class ProductColour
 
 #Region " CRUD Support Methods "
     ''' <summary> The active record Identifier value </summary>
-    Public Overrides Property ID() As Object
+    Public Overrides Property ID() As Object Implements IFileImportObjectValidator.ID
         Get
             ' Returns 0 for DBNull, so new and unset records both read as id 0.
             Return IIf(IsDBNull(mDataRow("ProductColourId")), 0, mDataRow("ProductColourId"))

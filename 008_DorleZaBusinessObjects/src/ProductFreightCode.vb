@@ -103,7 +103,7 @@ Public Class ProductFreightCode
    ''' A DBNull id reads as 0, which the class treats as unsaved. Assigning Nothing or DBNull stores
    ''' DBNull.
    ''' </summary>
-   Public Overrides Property ID() As Object
+   Public Overrides Property ID() As Object Implements DorleZa.Interfaces.IFileImportObjectValidator.ID
     Get
       If IsDBNull(mDataRow.Item(FieldNames.ProductFreightCodeID)) Then
         Return 0

@@ -74,7 +74,7 @@ Imports DorleZa.Interfaces
 
 #Region " Overrides "
 
-    Public ReadOnly Property DisplayClassName() As String Implements ICharacteristicType.CharacteristicType
+    Public ReadOnly Property DisplayClassName() As String Implements ICharacteristicType.DisplayClassName
         Get
             Return ClassNameToText
         End Get
@@ -356,7 +356,7 @@ Imports DorleZa.Interfaces
         Return FieldNames.ToArray
     End Function
 
-    Public Overrides Function OpenRecord(ByVal value As Object) As IMethodResult
+    Public Overrides Function OpenRecord(ByVal value As Object) As IMethodResult Implements ICharacteristicType.OpenRecord
         ' CInt(Nothing) is 0 in VB, so a missing value is rejected here too. A non-numeric value
         ' throws InvalidCastException.
         If CInt(value) = 0 Then Return New MethodResult(IMethodResult.MethodResultStatus.InvalidData, "Unable to open record where Id has not been specified.")
@@ -1223,25 +1223,25 @@ Imports DorleZa.Interfaces
         End With
     End Sub
 
-    Public Overrides ReadOnly Property FindMember As String
+    Public Overrides ReadOnly Property FindMember As String Implements ICharacteristicType.FindMember
         Get
             Return "ProductGroupCode"
         End Get
     End Property
 
-    Public Overrides ReadOnly Property PrimaryKeyFieldName As String
+    Public Overrides ReadOnly Property PrimaryKeyFieldName As String Implements ICharacteristicType.PrimaryKeyId
         Get
             Return "ProductGroupID"
         End Get
     End Property
 
-    Public Overrides ReadOnly Property TableName() As String
+    Public Overrides ReadOnly Property TableName() As String Implements ICharacteristicType.TableName
         Get
             Return ProductGroup.TABLE_NAME
         End Get
     End Property
 
-    <DisplayName("Description"), RadPropertyKey(TABLE_NAME, "ProductGroupDescription"), StringLength(50), Required(ErrorMessage:="Description is required")> Public Property DescriptionField() As String
+    <DisplayName("Description"), RadPropertyKey(TABLE_NAME, "ProductGroupDescription"), StringLength(50), Required(ErrorMessage:="Description is required")> Public Property DescriptionField() As String Implements ICharacteristicType.DescriptionField
         Get
             Return CType(mDataRow(ProductGroup.DISPLAY_FIELDNAME), String)
         End Get
@@ -1255,7 +1255,7 @@ Imports DorleZa.Interfaces
     ''' Fetch combo of all current non-deleted elements for display clients.
     ''' </summary>
     ''' <returns></returns>
-    Public Overrides Function FetchListForComboControl() As System.Data.DataTable
+    Public Overrides Function FetchListForComboControl() As System.Data.DataTable Implements ICharacteristicType.FetchListForComboControl
         Return FetchListForComboControl(New ProductGroup.FilterArguments)
     End Function
 
@@ -1269,7 +1269,7 @@ Imports DorleZa.Interfaces
     ''' <summary>
     ''' DBNull reads as 0, the unsaved value. Assigning Nothing stores DBNull.
     ''' </summary>
-    Public Overrides Property ID As Object
+    Public Overrides Property ID As Object Implements IFileImportObjectValidator.ID
         Get
             If IsDBNull(mDataRow("ProductGroupID")) Then
                 Return 0

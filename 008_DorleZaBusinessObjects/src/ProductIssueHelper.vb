@@ -18,7 +18,7 @@ Public Class ProductIssueHelper
         'loop the pallet data and add up all the weight for each product
         Dim pallets As New vw_ProductIssuePallets(mSysArgs, mDbTransaction)
         Dim packsArguments As New vw_ProductIssuePallets.FilterArguments()
-        packsArguments("=") = productIssueId
+        packsArguments.Id("=") = productIssueId
         Dim packsTable As DataTable = pallets.ListAsDataTable(packsArguments)
 
         'recreate productIssue lines

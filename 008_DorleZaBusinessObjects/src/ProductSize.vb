@@ -306,7 +306,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
 #End Region
 
-    Public ReadOnly Property DisplayClassName As String
+    Public ReadOnly Property DisplayClassName As String Implements ICharacteristicType.DisplayClassName
         Get
             Return ClassNameToText
         End Get
@@ -352,13 +352,13 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
 #End Region
 
-    Public Overrides ReadOnly Property FindMember As String
+    Public Overrides ReadOnly Property FindMember As String Implements ICharacteristicType.FindMember
         Get
             Return "ProductSizeCode"
         End Get
     End Property
 
-    Public Overrides ReadOnly Property PrimaryKeyFieldName As String
+    Public Overrides ReadOnly Property PrimaryKeyFieldName As String Implements ICharacteristicType.PrimaryKeyId
         Get
             Return "ProductSizeId"
         End Get
@@ -378,7 +378,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
 #Region " TableName "
 
-    Public Overrides ReadOnly Property TableName As String
+    Public Overrides ReadOnly Property TableName As String Implements ICharacteristicType.TableName
         Get
             Return TABLE_NAME
         End Get
@@ -400,7 +400,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
 #Region " ID "
 
-    Public Overrides Property ID() As Object
+    Public Overrides Property ID() As Object Implements IFileImportObjectValidator.ID
         Get
             ' A DBNull key reads as 0, the value that OpenRecord rejects and RecordData treats as
             ' a new record.
@@ -505,7 +505,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
     <DisplayName("Description")> <RadPropertyKey("[dbo].[ProductSize]", "ProductSizeDescription")>
     <System.ComponentModel.DataAnnotations.StringLength(50)>
-    <System.ComponentModel.DataAnnotations.Required(ErrorMessage:="Description is required")> Public Property DescriptionField() As String
+    <System.ComponentModel.DataAnnotations.Required(ErrorMessage:="Description is required")> Public Property DescriptionField() As String Implements ICharacteristicType.DescriptionField
         Get
             Return mDataRow(DISPLAY_FIELDNAME)
         End Get
@@ -744,7 +744,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
     Public Function GetIdByCode(ByVal value As String) As Integer
 
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
 
     End Function
 
@@ -762,7 +762,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
 #Region " Open ProductSize Record "
 
-    Public Overrides Function OpenRecord(ByVal value As Object) As IMethodResult
+    Public Overrides Function OpenRecord(ByVal value As Object) As IMethodResult Implements ICharacteristicType.OpenRecord
 
         ' CType(Nothing, Integer) gives 0 in Visual Basic, so Nothing also gets this FatalError
         ' result. A DBNull value throws InvalidCastException instead.
@@ -1751,7 +1751,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
     ''' <summary>
     ''' Return a Data Table used to populate dropdownlist.
     ''' </summary>
-    Public Overrides Function FetchListForComboControl() As DataTable
+    Public Overrides Function FetchListForComboControl() As DataTable Implements ICharacteristicType.FetchListForComboControl
 
         Dim sql As String
         Dim sqlOrderBy As String

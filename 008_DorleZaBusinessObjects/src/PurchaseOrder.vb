@@ -2095,7 +2095,7 @@ Public Class PurchaseOrder
         MyBase.SetDbTransaction(tran)
     End Sub
 
-    Public Function FetchCostCalculationData(keyId As List(Of Integer)) As DataTable
+    Public Function FetchCostCalculationData(keyId As List(Of Integer)) As DataTable Implements IOperationalCostClass.FetchCostCalculationData
         Return Nothing
     End Function
 

@@ -1703,7 +1703,7 @@ Public Class PurchaseOrderSundryCost
     ''' For characteristics the parent is the purchase order, so setting ParentId changes
     ''' PurchaseOrderId.
     ''' </summary>
-    Public Property ParentId As Integer Implements ICharacteristicParent.ParentId
+    Public Property ParentId As Integer
         Get
             Return PurchaseOrderId
         End Get
@@ -1717,7 +1717,7 @@ Public Class PurchaseOrderSundryCost
     ''' batches of 1000 so that each query's list stays bounded, and an empty input runs no
     ''' query. Exceptions come back as a failed ReturnValue instead of being thrown.
     ''' </summary>
-    Public Function FetchParentIds(costIds As IEnumerable(Of Integer)) As ReturnValue(Of IEnumerable(Of Integer))
+    Public Function FetchParentIds(costIds As IEnumerable(Of Integer)) As ReturnValue(Of IEnumerable(Of Integer)) Implements ICharacteristicParent.FetchParentIds
         Try
             Dim idsToReturn As IEnumerable(Of Integer)
             Dim dt As New DataTable
@@ -1790,7 +1790,7 @@ Public Class PurchaseOrderSundryCost
     ''' &gt;= used by the By overloads. Only the four listed properties are filled on the
     ''' returned values.
     ''' </summary>
-    Public Function GetCharacteristics(value As Integer, deleted As DateTime) As IEnumerable(Of ICharacteristicValue)
+    Public Function GetCharacteristics(value As Integer, deleted As DateTime) As IEnumerable(Of ICharacteristicValue) Implements ICharacteristicParent.GetCharacteristics
         Dim filterArgs As New OperationalCostCharacteristic.FilterArguments
         With filterArgs
             .CharacteristicParentId = 3

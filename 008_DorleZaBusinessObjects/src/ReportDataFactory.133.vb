@@ -70,7 +70,7 @@ Partial Public Class ReportDataFactory : Implements IReportDataFactory
                 ' filter was set. Both shapes come back as one flat list. If FieldValue is
                 ' Nothing, the result is a one-item list holding Nothing.
                 If TypeOf flt.FieldValue Is IList Then
-                    For Each val In CType(flt.FieldValue, IList)
+                    For Each val As Object In CType(flt.FieldValue, IList)
                         values.Add(val)
                     Next
                 Else
@@ -196,7 +196,7 @@ Partial Public Class ReportDataFactory : Implements IReportDataFactory
 
                 Dim values As New List(Of Object)
                 If TypeOf flt.FieldValue Is IList Then
-                    For Each val In CType(flt.FieldValue, IList)
+                    For Each val As Object In CType(flt.FieldValue, IList)
                         values.Add(val)
                     Next
                 Else
@@ -481,7 +481,7 @@ Partial Public Class ReportDataFactory : Implements IReportDataFactory
 
                 Dim values As New List(Of Object)
                 If TypeOf flt.FieldValue Is IList Then
-                    For Each val In CType(flt.FieldValue, IList)
+                    For Each val As Object In CType(flt.FieldValue, IList)
                         values.Add(val)
                     Next
                 Else
@@ -709,7 +709,7 @@ Partial Public Class ReportDataFactory : Implements IReportDataFactory
 
                 Dim values As New List(Of Object)
                 If TypeOf flt.FieldValue Is IList Then
-                    For Each val In CType(flt.FieldValue, IList)
+                    For Each val As Object In CType(flt.FieldValue, IList)
                         values.Add(val)
                     Next
                 Else

@@ -605,7 +605,7 @@ Partial Public Class ReportDataFactory
 
                 ' The drop-down is grouped from the same view as the filters, so its rows depend
                 ' on ReportByCriteria at the time of reading.
-                Return mSysArgs.GetDataTableGroupedByFieldName(ViewTableName, "DespatchID", "Despatch")
+                Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(mSysArgs, ViewTableName, "DespatchID", "Despatch")
             End Get
         End Property
 

@@ -109,7 +109,7 @@ Partial Public Class ReportDataFactory
         ' table.
         If mSysArgs Is Nothing Then Return Nothing
         ' The table is grouped on the ProductId field, with "Product" passed as the display name.
-        Return mSysArgs.GetDataTableGroupedByFieldName(Me.ViewTableName, "ProductId", "Product")
+        Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(mSysArgs, Me.ViewTableName, "ProductId", "Product")
       End Get
     End Property
     ''' <summary>
@@ -175,7 +175,7 @@ Partial Public Class ReportDataFactory
     Public ReadOnly Property Produce_DataSource As DataTable
       Get
         If mSysArgs Is Nothing Then Return Nothing
-        Return mSysArgs.GetDataTableGroupedByFieldName(Me.ViewTableName, "ProduceId", "Produce")
+        Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(mSysArgs, Me.ViewTableName, "ProduceId", "Produce")
       End Get
     End Property
     ''' <summary>

@@ -6,7 +6,6 @@ Imports System.ServiceModel
 Imports System.Web
 Imports System.Windows.Forms
 Imports DorleZa.Interfaces
-Imports System.Data.SqlClient.SqlParameter
 Imports System.Data
 Imports Newtonsoft.Json
 Imports System.ComponentModel

@@ -17,7 +17,7 @@ Partial Public Class ReportDataFactory
                 ' filter, returns EmptyDateValue. Callers should test against EmptyDateValue
                 ' rather than expect an exception.
                 Try
-                    Return GetFilterParameter(GetToParameterName(ColumnName:="ReceiptedDate")).FieldValue
+                    Return GetFilterParameter(GetToParameterName(fieldName:="ReceiptedDate")).FieldValue
                 Catch ex As Exception
                     Return EmptyDateValue
                 End Try
@@ -25,13 +25,13 @@ Partial Public Class ReportDataFactory
             Set(value As Date)
                 ' The description uses the current culture's short date format, so the time part
                 ' of the value does not appear in the report text.
-                SetFilter(Table:="dbo.InwardsReceipt",
+                SetFilter(tableName:="dbo.InwardsReceipt",
                         FieldName:="ReceiptedDate",
-                        DbType:=DbType.DateTime,
+                        dataType:=DbType.DateTime,
                         Value:=value,
-                        Operator:="<=",
+                        arithOperator:="<=",
                         Description:="Order Date <= " & value.ToShortDateString(),
-                        ShortDescription:=Me.GetFromParameterName(ColumnName:="ReceiptedDate"))
+                        parameterName:=Me.GetFromParameterName(fieldName:="ReceiptedDate"))
             End Set
         End Property
 
@@ -41,13 +41,13 @@ Partial Public Class ReportDataFactory
         ''' Date&gt;= last week".
         ''' </summary>
         Public Sub SetTipDate(ByVal value As Date, ByVal description As String, Optional arithOperator As String = "=")
-            SetFilter(Table:="Packrun_1",
+            SetFilter(tableName:="Packrun_1",
                     FieldName:="StartDateTime",
-                    DbType:=DbType.DateTime,
+                    dataType:=DbType.DateTime,
                     Value:=value,
-                    Operator:=arithOperator,
+                    arithOperator:=arithOperator,
                     Description:="Tip Date" & arithOperator & " " & description,
-                    ShortDescription:="TipDate")
+                    parameterName:="TipDate")
         End Sub
 
         ''' <summary>
@@ -57,19 +57,19 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property TipDate(Optional arithOperator As String = "=") As Date
             Get
-                Return GetFilterValue(Of Date)(Table:="Packrun_1",
+                Return GetFilterValue(Of Date)(tableName:="Packrun_1",
                                             FieldName:="StartDateTime")
             End Get
             Set(value As Date)
                 ' Convert.ToString keeps the time of day, so this description can show a time. The
                 ' From and To properties show the date only.
-                SetFilter(Table:="Packrun_1",
+                SetFilter(tableName:="Packrun_1",
                             FieldName:="StartDateTime",
-                            DbType:=DbType.DateTime,
+                            dataType:=DbType.DateTime,
                             Value:=value,
-                            Operator:=arithOperator,
+                            arithOperator:=arithOperator,
                             Description:="Tip Date " & arithOperator & " " & Convert.ToString(value),
-                            ShortDescription:="TipDate")
+                            parameterName:="TipDate")
             End Set
         End Property
 
@@ -96,11 +96,11 @@ Partial Public Class ReportDataFactory
             Set(value As String)
                 ' The dynamic filter carries the same ShortDescription "TipDate" as the fixed and
                 ' range forms, so all three represent the same report setting.
-                SetDynamicFilter(Table:="Packrun_1",
+                SetDynamicFilter(tableName:="Packrun_1",
                                 FieldName:="StartDateTime",
-                                DbType:=DbType.DateTime,
+                                dataType:=DbType.DateTime,
                                 DynamicParameterTypeID:=value,
-                                ShortDescription:="TipDate")
+                                parameterName:="TipDate")
             End Set
         End Property
 
@@ -109,7 +109,7 @@ Partial Public Class ReportDataFactory
         ''' formatted with the current culture's short date pattern.
         ''' </summary>
         Public Sub SetTipDateDateRange(ByVal fromDate As Date, ByVal toDate As Date)
-            SetDateRange(Table:="Packrun_1",
+            SetDateRange(tableName:="Packrun_1",
                     FieldName:="StartDateTime",
                     fromDate:=fromDate,
                     toDate:=toDate,
@@ -124,7 +124,7 @@ Partial Public Class ReportDataFactory
         Public Property FromTipDate() As Date
             Get
                 Try
-                    Return GetFilterParameter(Table:="Packrun_1", ColumnName:=GetFromParameterName(ColumnName:="StartDateTime")).FieldValue
+                    Return GetFilterParameter(tableName:="Packrun_1", parameterName:=GetFromParameterName(fieldName:="StartDateTime")).FieldValue
                 Catch ex As Exception
                     Return EmptyDateValue
                 End Try
@@ -132,13 +132,13 @@ Partial Public Class ReportDataFactory
             Set(value As Date)
                 ' Stored as ">=" so the bound is inclusive. A pallet tipped exactly at the given
                 ' date and time is kept.
-                SetFilter(Table:="Packrun_1",
+                SetFilter(tableName:="Packrun_1",
                             FieldName:="StartDateTime",
-                            DbType:=DbType.DateTime,
+                            dataType:=DbType.DateTime,
                             Value:=value,
-                            Operator:=">=",
+                            arithOperator:=">=",
                             Description:="Tip Date >= " & value.ToShortDateString(),
-                            ShortDescription:="TipDate")
+                            parameterName:="TipDate")
             End Set
         End Property
 
@@ -149,7 +149,7 @@ Partial Public Class ReportDataFactory
         Public Property ToTipDate() As Date
             Get
                 Try
-                    Return GetFilterParameter(Table:="Packrun_1", ColumnName:=GetToParameterName(ColumnName:="StartDateTime")).FieldValue
+                    Return GetFilterParameter(tableName:="Packrun_1", parameterName:=GetToParameterName(fieldName:="StartDateTime")).FieldValue
                 Catch ex As Exception
                     Return EmptyDateValue
                 End Try
@@ -157,13 +157,13 @@ Partial Public Class ReportDataFactory
             Set(value As Date)
                 ' Stored as "<=" so the bound is inclusive. With a date that has no time part,
                 ' this is midnight at the start of that day.
-                SetFilter(Table:="Packrun_1",
+                SetFilter(tableName:="Packrun_1",
                             FieldName:="StartDateTime",
-                            DbType:=DbType.DateTime,
+                            dataType:=DbType.DateTime,
                             Value:=value,
-                            Operator:="<=",
+                            arithOperator:="<=",
                             Description:="Tip Date <= " & value.ToShortDateString(),
-                            ShortDescription:="TipDate")
+                            parameterName:="TipDate")
             End Set
         End Property
 
@@ -172,13 +172,13 @@ Partial Public Class ReportDataFactory
         ''' operator defaults to equality.
         ''' </summary>
         Public Sub SetPackQuantity(ByVal value As Integer, ByVal description As String, Optional arithOperator As String = "=")
-            SetFilter(Table:="Pallet",
+            SetFilter(tableName:="Pallet",
                     FieldName:="Quantity",
-                    DbType:=DbType.Int32,
+                    dataType:=DbType.Int32,
                     Value:=value,
-                    Operator:=arithOperator,
+                    arithOperator:=arithOperator,
                     Description:="Pack Quantity" & arithOperator & " " & description,
-                    ShortDescription:="PackQuantity")
+                    parameterName:="PackQuantity")
         End Sub
 
         ''' <summary>
@@ -187,17 +187,17 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property PackQuantity(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)(Table:="Pallet",
+                Return GetFilterValue(Of Integer)(tableName:="Pallet",
                                             FieldName:="Quantity")
             End Get
             Set(value As Integer)
-                SetFilter(Table:="Pallet",
+                SetFilter(tableName:="Pallet",
                             FieldName:="Quantity",
-                            DbType:=DbType.Int32,
+                            dataType:=DbType.Int32,
                             Value:=value,
-                            Operator:=arithOperator,
+                            arithOperator:=arithOperator,
                             Description:="Pack Quantity " & arithOperator & " " & Convert.ToString(value),
-                            ShortDescription:="PackQuantity")
+                            parameterName:="PackQuantity")
             End Set
         End Property
 
@@ -206,13 +206,13 @@ Partial Public Class ReportDataFactory
         ''' the stored value is only the id.
         ''' </summary>
         Public Sub SetPackProductId(ByVal value As Integer, ByVal description As String, Optional arithOperator As String = "=")
-            SetFilter(Table:="Pallet",
+            SetFilter(tableName:="Pallet",
                     FieldName:="PackProductId",
-                    DbType:=DbType.Int32,
+                    dataType:=DbType.Int32,
                     Value:=value,
-                    Operator:=arithOperator,
+                    arithOperator:=arithOperator,
                     Description:="Pack Product" & arithOperator & " " & description,
-                    ShortDescription:="PackProductId")
+                    parameterName:="PackProductId")
         End Sub
 
         ''' <summary>
@@ -221,17 +221,17 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property PackProductId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)(Table:="Pallet",
+                Return GetFilterValue(Of Integer)(tableName:="Pallet",
                                             FieldName:="PackProductId")
             End Get
             Set(value As Integer)
-                SetFilter(Table:="Pallet",
+                SetFilter(tableName:="Pallet",
                             FieldName:="PackProductId",
-                            DbType:=DbType.Int32,
+                            dataType:=DbType.Int32,
                             Value:=value,
-                            Operator:=arithOperator,
+                            arithOperator:=arithOperator,
                             Description:="Pack Product " & arithOperator & " " & Convert.ToString(value),
-                            ShortDescription:="PackProductId")
+                            parameterName:="PackProductId")
             End Set
         End Property
 
@@ -257,7 +257,7 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property PackProductIds() As List(Of Object)
             Get
-                Dim productIdParameter As FilterParameter = Me.GetFilterParameter(ColumnName:="PackProductId")
+                Dim productIdParameter As FilterParameter = Me.GetFilterParameter(parameterName:="PackProductId")
                 ' No filter set gives an empty list, never Nothing.
                 If productIdParameter Is Nothing Then Return New List(Of Object)
                 ' A new list is built each time, so adding to or removing from the result does not
@@ -279,11 +279,11 @@ Partial Public Class ReportDataFactory
             Set(value As List(Of Object))
                 ' Assigning here stores no Description or ShortDescription. Use SetPackProductIds
                 ' when the report needs readable text.
-                SetFilter(Table:="Pallet",
+                SetFilter(tableName:="Pallet",
                             FieldName:="PackProductId",
-                            DbType:=DbType.Int32,
+                            dataType:=DbType.Int32,
                             Value:=value,
-                            Operator:="=")
+                            arithOperator:="=")
             End Set
         End Property
 
@@ -308,13 +308,13 @@ Partial Public Class ReportDataFactory
                 descr = String.Empty
             End If
 
-            SetFilter(Table:="Pallet",
+            SetFilter(tableName:="Pallet",
                         FieldName:="PackProductId",
-                        DbType:=DbType.Int32,
+                        dataType:=DbType.Int32,
                         Value:=values,
-                        Operator:="=",
+                        arithOperator:="=",
                         Description:=descr,
-                        ShortDescription:="PackProductId")
+                        parameterName:="PackProductId")
 
         End Sub
 
@@ -322,13 +322,13 @@ Partial Public Class ReportDataFactory
         ''' Single pack variety filter on cte_ProductDetails_1, with a caller-supplied description.
         ''' </summary>
         Public Sub SetPackVarietyId(ByVal value As Integer, ByVal description As String, Optional arithOperator As String = "=")
-            SetFilter(Table:="cte_ProductDetails_1",
+            SetFilter(tableName:="cte_ProductDetails_1",
                     FieldName:="PackVarietyId",
-                    DbType:=DbType.Int32,
+                    dataType:=DbType.Int32,
                     Value:=value,
-                    Operator:=arithOperator,
+                    arithOperator:=arithOperator,
                     Description:="Pack Variety" & arithOperator & " " & description,
-                    ShortDescription:="PackVarietyId")
+                    parameterName:="PackVarietyId")
         End Sub
 
         ''' <summary>
@@ -336,17 +336,17 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property PackVarietyId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)(Table:="cte_ProductDetails_1",
+                Return GetFilterValue(Of Integer)(tableName:="cte_ProductDetails_1",
                                             FieldName:="PackVarietyId")
             End Get
             Set(value As Integer)
-                SetFilter(Table:="cte_ProductDetails_1",
+                SetFilter(tableName:="cte_ProductDetails_1",
                             FieldName:="PackVarietyId",
-                            DbType:=DbType.Int32,
+                            dataType:=DbType.Int32,
                             Value:=value,
-                            Operator:=arithOperator,
+                            arithOperator:=arithOperator,
                             Description:="Pack Variety " & arithOperator & " " & Convert.ToString(value),
-                            ShortDescription:="PackVarietyId")
+                            parameterName:="PackVarietyId")
             End Set
         End Property
 
@@ -370,7 +370,7 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property PackVarietyIds() As List(Of Object)
             Get
-                Dim productIdParameter As FilterParameter = Me.GetFilterParameter(ColumnName:="PackVarietyId")
+                Dim productIdParameter As FilterParameter = Me.GetFilterParameter(parameterName:="PackVarietyId")
                 If productIdParameter Is Nothing Then Return New List(Of Object)
                 Dim productIds As New List(Of Object)
                 If TypeOf productIdParameter.FieldValue Is System.Collections.IList Then
@@ -384,11 +384,11 @@ Partial Public Class ReportDataFactory
             End Get
             Set(value As List(Of Object))
                 ' No description is stored. SetPackVarietyIds supplies readable text.
-                SetFilter(Table:="cte_ProductDetails_1",
+                SetFilter(tableName:="cte_ProductDetails_1",
                             FieldName:="PackVarietyId",
-                            DbType:=DbType.Int32,
+                            dataType:=DbType.Int32,
                             Value:=value,
-                            Operator:="=")
+                            arithOperator:="=")
             End Set
         End Property
 
@@ -407,13 +407,13 @@ Partial Public Class ReportDataFactory
                 descr = String.Empty
             End If
 
-            SetFilter(Table:="cte_ProductDetails_1",
+            SetFilter(tableName:="cte_ProductDetails_1",
                         FieldName:="VarietyId",
-                        DbType:=DbType.Int32,
+                        dataType:=DbType.Int32,
                         Value:=values,
-                        Operator:="=",
+                        arithOperator:="=",
                         Description:=descr,
-                        ShortDescription:="PackVarietyId")
+                        parameterName:="PackVarietyId")
 
         End Sub
 
@@ -421,13 +421,13 @@ Partial Public Class ReportDataFactory
         ''' Single pack grade filter on cte_ProductDetails_1, with a caller-supplied description.
         ''' </summary>
         Public Sub SetPackGradeId(ByVal value As Integer, ByVal description As String, Optional arithOperator As String = "=")
-            SetFilter(Table:="cte_ProductDetails_1",
+            SetFilter(tableName:="cte_ProductDetails_1",
                     FieldName:="PackGradeId",
-                    DbType:=DbType.Int32,
+                    dataType:=DbType.Int32,
                     Value:=value,
-                    Operator:=arithOperator,
+                    arithOperator:=arithOperator,
                     Description:="Pack Grade" & arithOperator & " " & description,
-                    ShortDescription:="PackGradeId")
+                    parameterName:="PackGradeId")
         End Sub
 
         ''' <summary>
@@ -435,17 +435,17 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property PackGradeId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)(Table:="cte_ProductDetails_1",
+                Return GetFilterValue(Of Integer)(tableName:="cte_ProductDetails_1",
                                             FieldName:="PackGradeId")
             End Get
             Set(value As Integer)
-                SetFilter(Table:="cte_ProductDetails_1",
+                SetFilter(tableName:="cte_ProductDetails_1",
                             FieldName:="PackGradeId",
-                            DbType:=DbType.Int32,
+                            dataType:=DbType.Int32,
                             Value:=value,
-                            Operator:=arithOperator,
+                            arithOperator:=arithOperator,
                             Description:="Pack Grade " & arithOperator & " " & Convert.ToString(value),
-                            ShortDescription:="PackGradeId")
+                            parameterName:="PackGradeId")
             End Set
         End Property
 
@@ -469,7 +469,7 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property PackGradeIds() As List(Of Object)
             Get
-                Dim productIdParameter As FilterParameter = Me.GetFilterParameter(ColumnName:="PackGradeId")
+                Dim productIdParameter As FilterParameter = Me.GetFilterParameter(parameterName:="PackGradeId")
                 If productIdParameter Is Nothing Then Return New List(Of Object)
                 Dim productIds As New List(Of Object)
                 If TypeOf productIdParameter.FieldValue Is System.Collections.IList Then
@@ -483,11 +483,11 @@ Partial Public Class ReportDataFactory
             End Get
             Set(value As List(Of Object))
                 ' No description is stored. SetPackGradeIds supplies readable text.
-                SetFilter(Table:="cte_ProductDetails_1",
+                SetFilter(tableName:="cte_ProductDetails_1",
                             FieldName:="PackGradeId",
-                            DbType:=DbType.Int32,
+                            dataType:=DbType.Int32,
                             Value:=value,
-                            Operator:="=")
+                            arithOperator:="=")
             End Set
         End Property
 
@@ -506,13 +506,13 @@ Partial Public Class ReportDataFactory
                 descr = String.Empty
             End If
 
-            SetFilter(Table:="cte_ProductDetails_1",
+            SetFilter(tableName:="cte_ProductDetails_1",
                         FieldName:="GradeId",
-                        DbType:=DbType.Int32,
+                        dataType:=DbType.Int32,
                         Value:=values,
-                        Operator:="=",
+                        arithOperator:="=",
                         Description:=descr,
-                        ShortDescription:="PackGradeId")
+                        parameterName:="PackGradeId")
 
         End Sub
 
@@ -520,13 +520,13 @@ Partial Public Class ReportDataFactory
         ''' Single pack produce filter on cte_ProductDetails_1, with a caller-supplied description.
         ''' </summary>
         Public Sub SetPackProduceId(ByVal value As Integer, ByVal description As String, Optional arithOperator As String = "=")
-            SetFilter(Table:="cte_ProductDetails_1",
+            SetFilter(tableName:="cte_ProductDetails_1",
                     FieldName:="PackProduceId",
-                    DbType:=DbType.Int32,
+                    dataType:=DbType.Int32,
                     Value:=value,
-                    Operator:=arithOperator,
+                    arithOperator:=arithOperator,
                     Description:="Pack Produce" & arithOperator & " " & description,
-                    ShortDescription:="PackProduceId")
+                    parameterName:="PackProduceId")
         End Sub
 
         ''' <summary>
@@ -534,17 +534,17 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property PackProduceId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)(Table:="cte_ProductDetails_1",
+                Return GetFilterValue(Of Integer)(tableName:="cte_ProductDetails_1",
                                             FieldName:="PackProduceId")
             End Get
             Set(value As Integer)
-                SetFilter(Table:="cte_ProductDetails_1",
+                SetFilter(tableName:="cte_ProductDetails_1",
                             FieldName:="PackProduceId",
-                            DbType:=DbType.Int32,
+                            dataType:=DbType.Int32,
                             Value:=value,
-                            Operator:=arithOperator,
+                            arithOperator:=arithOperator,
                             Description:="Pack Produce " & arithOperator & " " & Convert.ToString(value),
-                            ShortDescription:="PackProduceId")
+                            parameterName:="PackProduceId")
             End Set
         End Property
 
@@ -568,7 +568,7 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property PackProduceIds() As List(Of Object)
             Get
-                Dim productIdParameter As FilterParameter = Me.GetFilterParameter(ColumnName:="PackProduceId")
+                Dim productIdParameter As FilterParameter = Me.GetFilterParameter(parameterName:="PackProduceId")
                 If productIdParameter Is Nothing Then Return New List(Of Object)
                 Dim productIds As New List(Of Object)
                 If TypeOf productIdParameter.FieldValue Is System.Collections.IList Then
@@ -582,11 +582,11 @@ Partial Public Class ReportDataFactory
             End Get
             Set(value As List(Of Object))
                 ' No description is stored. SetPackProduceIds supplies readable text.
-                SetFilter(Table:="cte_ProductDetails_1",
+                SetFilter(tableName:="cte_ProductDetails_1",
                             FieldName:="PackProduceId",
-                            DbType:=DbType.Int32,
+                            dataType:=DbType.Int32,
                             Value:=value,
-                            Operator:="=")
+                            arithOperator:="=")
             End Set
         End Property
 
@@ -605,13 +605,13 @@ Partial Public Class ReportDataFactory
                 descr = String.Empty
             End If
 
-            SetFilter(Table:="cte_ProductDetails_1",
+            SetFilter(tableName:="cte_ProductDetails_1",
                         FieldName:="ProduceId",
-                        DbType:=DbType.Int32,
+                        dataType:=DbType.Int32,
                         Value:=values,
-                        Operator:="=",
+                        arithOperator:="=",
                         Description:=descr,
-                        ShortDescription:="PackProduceId")
+                        parameterName:="PackProduceId")
 
         End Sub
 
@@ -620,13 +620,13 @@ Partial Public Class ReportDataFactory
         ''' HandlingUnitId.
         ''' </summary>
         Public Sub SetPackHandlingUnitId(ByVal value As Integer, ByVal description As String, Optional arithOperator As String = "=")
-            SetFilter(Table:="cte_ProductDetails_1",
+            SetFilter(tableName:="cte_ProductDetails_1",
                     FieldName:="HandlingUnitId",
-                    DbType:=DbType.Int32,
+                    dataType:=DbType.Int32,
                     Value:=value,
-                    Operator:=arithOperator,
+                    arithOperator:=arithOperator,
                     Description:="Pack Handling Unit" & arithOperator & " " & description,
-                    ShortDescription:="PackHandlingUnitId")
+                    parameterName:="PackHandlingUnitId")
         End Sub
 
         ''' <summary>
@@ -634,17 +634,17 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property PackHandlingUnitId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)(Table:="cte_ProductDetails_1",
+                Return GetFilterValue(Of Integer)(tableName:="cte_ProductDetails_1",
                                             FieldName:="HandlingUnitId")
             End Get
             Set(value As Integer)
-                SetFilter(Table:="cte_ProductDetails_1",
+                SetFilter(tableName:="cte_ProductDetails_1",
                             FieldName:="HandlingUnitId",
-                            DbType:=DbType.Int32,
+                            dataType:=DbType.Int32,
                             Value:=value,
-                            Operator:=arithOperator,
+                            arithOperator:=arithOperator,
                             Description:="Pack Handling Unit " & arithOperator & " " & Convert.ToString(value),
-                            ShortDescription:="PackHandlingUnitId")
+                            parameterName:="PackHandlingUnitId")
             End Set
         End Property
 
@@ -669,7 +669,7 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property PackHandlingUnitIds() As List(Of Object)
             Get
-                Dim productIdParameter As FilterParameter = Me.GetFilterParameter(ColumnName:="HandlingUnitId")
+                Dim productIdParameter As FilterParameter = Me.GetFilterParameter(parameterName:="HandlingUnitId")
                 If productIdParameter Is Nothing Then Return New List(Of Object)
                 Dim productIds As New List(Of Object)
                 If TypeOf productIdParameter.FieldValue Is System.Collections.IList Then
@@ -683,11 +683,11 @@ Partial Public Class ReportDataFactory
             End Get
             Set(value As List(Of Object))
                 ' No description is stored. SetPackHandlingUnitIds supplies readable text.
-                SetFilter(Table:="cte_ProductDetails_1",
+                SetFilter(tableName:="cte_ProductDetails_1",
                             FieldName:="HandlingUnitId",
-                            DbType:=DbType.Int32,
+                            dataType:=DbType.Int32,
                             Value:=value,
-                            Operator:="=")
+                            arithOperator:="=")
             End Set
         End Property
 
@@ -697,7 +697,7 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property PackHandlingUnitTypeIds() As List(Of Object)
             Get
-                Dim productIdParameter As FilterParameter = Me.GetFilterParameter(ColumnName:="HandlingUnitTypeId")
+                Dim productIdParameter As FilterParameter = Me.GetFilterParameter(parameterName:="HandlingUnitTypeId")
                 If productIdParameter Is Nothing Then Return New List(Of Object)
                 Dim productIds As New List(Of Object)
                 If TypeOf productIdParameter.FieldValue Is System.Collections.IList Then
@@ -711,11 +711,11 @@ Partial Public Class ReportDataFactory
             End Get
             Set(value As List(Of Object))
                 ' No description is stored. SetPackHandlingUnitTypeIds supplies readable text.
-                SetFilter(Table:="cte_ProductDetails_1",
+                SetFilter(tableName:="cte_ProductDetails_1",
                             FieldName:="HandlingUnitTypeId",
-                            DbType:=DbType.Int32,
+                            dataType:=DbType.Int32,
                             Value:=value,
-                            Operator:="=")
+                            arithOperator:="=")
             End Set
         End Property
 
@@ -734,13 +734,13 @@ Partial Public Class ReportDataFactory
                 descr = String.Empty
             End If
 
-            SetFilter(Table:="cte_ProductDetails_1",
+            SetFilter(tableName:="cte_ProductDetails_1",
                         FieldName:="HandlingUnitTypeId",
-                        DbType:=DbType.Int32,
+                        dataType:=DbType.Int32,
                         Value:=values,
-                        Operator:="=",
+                        arithOperator:="=",
                         Description:=descr,
-                        ShortDescription:="PackHandlingUnitTypeId")
+                        parameterName:="PackHandlingUnitTypeId")
 
         End Sub
 
@@ -759,13 +759,13 @@ Partial Public Class ReportDataFactory
                 descr = String.Empty
             End If
 
-            SetFilter(Table:="cte_ProductDetails_1",
+            SetFilter(tableName:="cte_ProductDetails_1",
                         FieldName:="HandlingUnitId",
-                        DbType:=DbType.Int32,
+                        dataType:=DbType.Int32,
                         Value:=values,
-                        Operator:="=",
+                        arithOperator:="=",
                         Description:=descr,
-                        ShortDescription:="PackHandlingUnitId")
+                        parameterName:="PackHandlingUnitId")
 
         End Sub
 
@@ -775,7 +775,7 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property PackPackTypeIds() As List(Of Object)
             Get
-                Dim productIdParameter As FilterParameter = Me.GetFilterParameter(ColumnName:="PackPackTypeId")
+                Dim productIdParameter As FilterParameter = Me.GetFilterParameter(parameterName:="PackPackTypeId")
                 If productIdParameter Is Nothing Then Return New List(Of Object)
                 Dim productIds As New List(Of Object)
                 If TypeOf productIdParameter.FieldValue Is System.Collections.IList Then
@@ -789,11 +789,11 @@ Partial Public Class ReportDataFactory
             End Get
             Set(value As List(Of Object))
                 ' No description is stored. SetPackPackTypeIds supplies readable text.
-                SetFilter(Table:="cte_ProductDetails_1",
+                SetFilter(tableName:="cte_ProductDetails_1",
                             FieldName:="PackTypeId",
-                            DbType:=DbType.Int32,
+                            dataType:=DbType.Int32,
                             Value:=value,
-                            Operator:="=")
+                            arithOperator:="=")
             End Set
         End Property
 
@@ -812,13 +812,13 @@ Partial Public Class ReportDataFactory
                 descr = String.Empty
             End If
 
-            SetFilter(Table:="cte_ProductDetails_1",
+            SetFilter(tableName:="cte_ProductDetails_1",
                         FieldName:="PackTypeId",
-                        DbType:=DbType.Int32,
+                        dataType:=DbType.Int32,
                         Value:=values,
-                        Operator:="=",
+                        arithOperator:="=",
                         Description:=descr,
-                        ShortDescription:="PackPackTypeId")
+                        parameterName:="PackPackTypeId")
 
         End Sub
 
@@ -826,13 +826,13 @@ Partial Public Class ReportDataFactory
         ''' Single product size filter on ProductSizeId, with a caller-supplied description.
         ''' </summary>
         Public Sub SetPackProductSizeId(ByVal value As Integer, ByVal description As String, Optional arithOperator As String = "=")
-            SetFilter(Table:="cte_ProductDetails_1",
+            SetFilter(tableName:="cte_ProductDetails_1",
                     FieldName:="ProductSizeId",
-                    DbType:=DbType.Int32,
+                    dataType:=DbType.Int32,
                     Value:=value,
-                    Operator:=arithOperator,
+                    arithOperator:=arithOperator,
                     Description:="Pack Product Size" & arithOperator & " " & description,
-                    ShortDescription:="PackProductSizeId")
+                    parameterName:="PackProductSizeId")
         End Sub
 
         ''' <summary>
@@ -840,17 +840,17 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property PackProductSizeId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)(Table:="cte_ProductDetails_1",
+                Return GetFilterValue(Of Integer)(tableName:="cte_ProductDetails_1",
                                             FieldName:="ProductSizeId")
             End Get
             Set(value As Integer)
-                SetFilter(Table:="cte_ProductDetails_1",
+                SetFilter(tableName:="cte_ProductDetails_1",
                             FieldName:="ProductSizeId",
-                            DbType:=DbType.Int32,
+                            dataType:=DbType.Int32,
                             Value:=value,
-                            Operator:=arithOperator,
+                            arithOperator:=arithOperator,
                             Description:="Pack Product Size " & arithOperator & " " & Convert.ToString(value),
-                            ShortDescription:="PackProductSizeId")
+                            parameterName:="PackProductSizeId")
             End Set
         End Property
 
@@ -874,7 +874,7 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property PackProductSizeIds() As List(Of Object)
             Get
-                Dim productIdParameter As FilterParameter = Me.GetFilterParameter(ColumnName:="PackProductSizeId")
+                Dim productIdParameter As FilterParameter = Me.GetFilterParameter(parameterName:="PackProductSizeId")
                 If productIdParameter Is Nothing Then Return New List(Of Object)
                 Dim productIds As New List(Of Object)
                 If TypeOf productIdParameter.FieldValue Is System.Collections.IList Then
@@ -888,11 +888,11 @@ Partial Public Class ReportDataFactory
             End Get
             Set(value As List(Of Object))
                 ' No description is stored. SetPackProductSizeIds supplies readable text.
-                SetFilter(Table:="cte_ProductDetails_1",
+                SetFilter(tableName:="cte_ProductDetails_1",
                             FieldName:="ProductSizeId",
-                            DbType:=DbType.Int32,
+                            dataType:=DbType.Int32,
                             Value:=value,
-                            Operator:="=")
+                            arithOperator:="=")
             End Set
         End Property
 
@@ -911,13 +911,13 @@ Partial Public Class ReportDataFactory
                 descr = String.Empty
             End If
 
-            SetFilter(Table:="cte_ProductDetails_1",
+            SetFilter(tableName:="cte_ProductDetails_1",
                         FieldName:="ProductSizeId",
-                        DbType:=DbType.Int32,
+                        dataType:=DbType.Int32,
                         Value:=values,
-                        Operator:="=",
+                        arithOperator:="=",
                         Description:=descr,
-                        ShortDescription:="PackProductSizeId")
+                        parameterName:="PackProductSizeId")
 
         End Sub
 
@@ -925,13 +925,13 @@ Partial Public Class ReportDataFactory
         ''' Single product colour filter, set with a description.
         ''' </summary>
         Public Sub SetPackProductColourId(ByVal value As Integer, ByVal description As String, Optional arithOperator As String = "=")
-            SetFilter(Table:="cte_ProductDetails_1",
+            SetFilter(tableName:="cte_ProductDetails_1",
                     FieldName:="ProductColourId",
-                    DbType:=DbType.Int32,
+                    dataType:=DbType.Int32,
                     Value:=value,
-                    Operator:=arithOperator,
+                    arithOperator:=arithOperator,
                     Description:="Pack Product Colour" & arithOperator & " " & description,
-                    ShortDescription:="PackProductColourId")
+                    parameterName:="PackProductColourId")
         End Sub
 
         ''' <summary>
@@ -939,7 +939,7 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property PackProductColourId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)(Table:="cte_ProductDetails_1",
+                Return GetFilterValue(Of Integer)(tableName:="cte_ProductDetails_1",
                                             FieldName:="ProductColourId")
             End Get
             Set(value As Integer)

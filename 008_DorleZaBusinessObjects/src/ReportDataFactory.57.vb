@@ -18,7 +18,7 @@ Partial Public Class ReportDataFactory
                 If mSysArgs Is Nothing Then Return Nothing
                 ' The third argument is the label for the grouped table, the same text used in
                 ' this filter's description.
-                Return mSysArgs.GetDataTableGroupedByFieldName("cte_ProductDetails_1", "ProductColourId", "Pack Product Colour")
+                Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(mSysArgs, "cte_ProductDetails_1", "ProductColourId", "Pack Product Colour")
             End Get
         End Property
 
@@ -94,7 +94,7 @@ Partial Public Class ReportDataFactory
         Public ReadOnly Property PackBrand_DataSource() As Global.System.Data.DataTable
             Get
                 If mSysArgs Is Nothing Then Return Nothing
-                Return mSysArgs.GetDataTableGroupedByFieldName("cte_ProductDetails_1", "PackBrandId", "Pack Brand")
+                Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(mSysArgs, "cte_ProductDetails_1", "PackBrandId", "Pack Brand")
             End Get
         End Property
 
@@ -151,7 +151,7 @@ Partial Public Class ReportDataFactory
         Public ReadOnly Property PackBatch_DataSource() As Global.System.Data.DataTable
             Get
                 If mSysArgs Is Nothing Then Return Nothing
-                Return mSysArgs.GetDataTableGroupedByFieldName("Pallet", "PackBatchId", "Pack Batch")
+                Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(mSysArgs, "Pallet", "PackBatchId", "Pack Batch")
             End Get
         End Property
 
@@ -211,7 +211,7 @@ Partial Public Class ReportDataFactory
         Public ReadOnly Property PackPlanting_DataSource() As Global.System.Data.DataTable
             Get
                 If mSysArgs Is Nothing Then Return Nothing
-                Return mSysArgs.GetDataTableGroupedByFieldName("#tmp_Supplier", "PackPlantingId", "Pack Planting")
+                Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(mSysArgs, "#tmp_Supplier", "PackPlantingId", "Pack Planting")
             End Get
         End Property
 
@@ -267,7 +267,7 @@ Partial Public Class ReportDataFactory
         Public ReadOnly Property PackSupplierModule_DataSource() As Global.System.Data.DataTable
             Get
                 If mSysArgs Is Nothing Then Return Nothing
-                Return mSysArgs.GetDataTableGroupedByFieldName("#tmp_Supplier", "PackSupplierModuleId", "Pack Supplier Module")
+                Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(mSysArgs, "#tmp_Supplier", "PackSupplierModuleId", "Pack Supplier Module")
             End Get
         End Property
 
@@ -323,7 +323,7 @@ Partial Public Class ReportDataFactory
         Public ReadOnly Property PackSupplier_DataSource() As Global.System.Data.DataTable
             Get
                 If mSysArgs Is Nothing Then Return Nothing
-                Return mSysArgs.GetDataTableGroupedByFieldName("#tmp_Supplier", "PackSupplierId", "Pack Supplier")
+                Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(mSysArgs, "#tmp_Supplier", "PackSupplierId", "Pack Supplier")
             End Get
         End Property
 

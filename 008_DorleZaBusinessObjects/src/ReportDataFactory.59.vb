@@ -914,7 +914,7 @@ Partial Public Class ReportDataFactory
                 Return Me.GetFilterValue(Of String)(ViewTableName, "PalletStatusDescription", String.Empty)
             End Get
             Set(ByVal value As String)
-              mSysArgs.SetFilter(ViewTableName, "PalletStatusDescription", DbType.String, value, arithOperator,
+              Me.SetFilter(ViewTableName, "PalletStatusDescription", DbType.String, value, arithOperator,
                                  GenerateFilterDescription("Pallet Status Description", arithOperator, value),
                                  "PalletStatusDescription")
             End Set

@@ -13,6 +13,13 @@ Partial Public Class ReportDataFactory
   Partial Public Class PalletReportCriteriaArguments
     Inherits Torvovia.Core.FilterArguments
 
+    ''' <summary>
+    ''' The report text of a filter: the label, the operator and the value, as in "Pallet Type= 5".
+    ''' </summary>
+    Private Shared Function GenerateFilterDescription(ByVal displayName As String, ByVal arithOperator As String, ByVal value As Object) As String
+      Return displayName & arithOperator & " " & Convert.ToString(value)
+    End Function
+
     Public Sub SetPackStatusIds(values As List(Of Object))
       Dim description As String = String.Empty
       Me.SetFilter(ViewTableName, "PackStatusID", DbType.Int32, values, "=",
@@ -31,8 +38,8 @@ Partial Public Class ReportDataFactory
     End Sub
     ''' <summary>
     ''' The getter ignores arithOperator, so reading back does not show which operator was set.
-    ''' The setter writes through mSysArgs and builds its text from the raw id through
-    ''' GenerateFilterDescription. SetPalletTypeId writes through Me and uses the caller's
+    ''' The setter builds its text from the raw id through
+    ''' GenerateFilterDescription. SetPalletTypeId uses the caller's
     ''' description.
     ''' </summary>
     Public Property PalletTypeId(Optional ByVal arithOperator As String = "=") As Integer
@@ -40,7 +47,7 @@ Partial Public Class ReportDataFactory
         Return GetFilterValue(Of Integer)(ViewTableName, "PalletTypeID", Nothing)
       End Get
       Set
-        mSysArgs.SetFilter(ViewTableName, "PalletTypeID", DbType.Int32, value, arithOperator,
+        Me.SetFilter(ViewTableName, "PalletTypeID", DbType.Int32, value, arithOperator,
                            GenerateFilterDescription("Pallet Type", arithOperator, value),
                            "PalletTypeID")
       End Set
@@ -56,7 +63,7 @@ Partial Public Class ReportDataFactory
         If mSysArgs Is Nothing Then
           Return Nothing
         Else
-          Return mSysArgs.GetDataTableGroupedByFieldName(ViewTableName, "PalletTypeID", "Pallet Type")
+          Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(mSysArgs, ViewTableName, "PalletTypeID", "Pallet Type")
         End If
       End Get
     End Property
@@ -131,7 +138,7 @@ Partial Public Class ReportDataFactory
         Return GetFilterValue(Of String)(ViewTableName, "PalletTypeCode", Nothing)
       End Get
       Set
-        mSysArgs.SetFilter(ViewTableName, "PalletTypeCode", DbType.String, value, arithOperator,
+        Me.SetFilter(ViewTableName, "PalletTypeCode", DbType.String, value, arithOperator,
                            GenerateFilterDescription("Pallet Type Code", arithOperator, value),
                            "PalletTypeCode")
       End Set
@@ -146,7 +153,7 @@ Partial Public Class ReportDataFactory
         Return GetFilterValue(Of String)(ViewTableName, "PalletTypeDescription", Nothing)
       End Get
       Set
-        mSysArgs.SetFilter(ViewTableName, "PalletTypeDescription", DbType.String, value, arithOperator,
+        Me.SetFilter(ViewTableName, "PalletTypeDescription", DbType.String, value, arithOperator,
                            GenerateFilterDescription("Pallet Type Description", arithOperator, value),
                            "PalletTypeDescription")
       End Set
@@ -160,7 +167,7 @@ Partial Public Class ReportDataFactory
         Return GetFilterValue(Of YesNoAnyState)(ViewTableName, "IsBinPalletType", Nothing)
       End Get
       Set
-        mSysArgs.SetYesNoAnyStateFilter(ViewTableName, "IsBinPalletType", value, arithOperator,
+        Me.SetYesNoAnyStateFilter(ViewTableName, "IsBinPalletType", value, arithOperator,
                                         GenerateFilterDescription("Is Bin Pallet Type", arithOperator, value))
       End Set
     End Property
@@ -179,7 +186,7 @@ Partial Public Class ReportDataFactory
         Return GetFilterValue(Of Integer)(ViewTableName, "FacilityId", Nothing)
       End Get
       Set
-        mSysArgs.SetFilter(ViewTableName, "FacilityId", DbType.Int32, value, arithOperator,
+        Me.SetFilter(ViewTableName, "FacilityId", DbType.Int32, value, arithOperator,
                            GenerateFilterDescription("Facility", arithOperator, value),
                            "FacilityId")
       End Set
@@ -194,7 +201,7 @@ Partial Public Class ReportDataFactory
         If mSysArgs Is Nothing Then
           Return Nothing
         Else
-          Return mSysArgs.GetDataTableGroupedByFieldName(ViewTableName, "FacilityId", "Facility")
+          Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(mSysArgs, ViewTableName, "FacilityId", "Facility")
         End If
       End Get
     End Property
@@ -297,7 +304,7 @@ Partial Public Class ReportDataFactory
         Return GetFilterValue(Of String)(ViewTableName, "FacilityCode", Nothing)
       End Get
       Set
-        mSysArgs.SetFilter(ViewTableName, "FacilityCode", DbType.String, value, arithOperator,
+        Me.SetFilter(ViewTableName, "FacilityCode", DbType.String, value, arithOperator,
                            GenerateFilterDescription("Facility Code", arithOperator, value),
                            "FacilityCode")
       End Set
@@ -312,7 +319,7 @@ Partial Public Class ReportDataFactory
         Return GetFilterValue(Of String)(ViewTableName, "FacilityDescription", Nothing)
       End Get
       Set
-        mSysArgs.SetFilter(ViewTableName, "FacilityDescription", DbType.String, value, arithOperator,
+        Me.SetFilter(ViewTableName, "FacilityDescription", DbType.String, value, arithOperator,
                            GenerateFilterDescription("Facility Description", arithOperator, value),
                            "FacilityDescription")
       End Set
@@ -332,7 +339,7 @@ Partial Public Class ReportDataFactory
         Return GetFilterValue(Of Integer)(ViewTableName, "ProductId", Nothing)
       End Get
       Set
-        mSysArgs.SetFilter(ViewTableName, "ProductId", DbType.Int32, value, arithOperator,
+        Me.SetFilter(ViewTableName, "ProductId", DbType.Int32, value, arithOperator,
                            GenerateFilterDescription("Product", arithOperator, value),
                            "ProductId")
       End Set
@@ -347,7 +354,7 @@ Partial Public Class ReportDataFactory
         If mSysArgs Is Nothing Then
           Return Nothing
         Else
-          Return mSysArgs.GetDataTableGroupedByFieldName(ViewTableName, "ProductId", "Product")
+          Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(mSysArgs, ViewTableName, "ProductId", "Product")
         End If
       End Get
     End Property
@@ -404,7 +411,7 @@ Partial Public Class ReportDataFactory
         Return GetFilterValue(Of String)(ViewTableName, "ProductCode", Nothing)
       End Get
       Set
-        mSysArgs.SetFilter(ViewTableName, "ProductCode", DbType.String, value, arithOperator,
+        Me.SetFilter(ViewTableName, "ProductCode", DbType.String, value, arithOperator,
                            GenerateFilterDescription("Product Code", arithOperator, value),
                            "ProductCode")
       End Set
@@ -419,7 +426,7 @@ Partial Public Class ReportDataFactory
         Return GetFilterValue(Of String)(ViewTableName, "ProductDescription", Nothing)
       End Get
       Set
-        mSysArgs.SetFilter(ViewTableName, "ProductDescription", DbType.String, value, arithOperator,
+        Me.SetFilter(ViewTableName, "ProductDescription", DbType.String, value, arithOperator,
                            GenerateFilterDescription("Product Description", arithOperator, value),
                            "ProductDescription")
       End Set
@@ -438,7 +445,7 @@ Partial Public Class ReportDataFactory
         Return GetFilterValue(Of Integer)(ViewTableName, "VarietyId", Nothing)
       End Get
       Set
-        mSysArgs.SetFilter(ViewTableName, "VarietyId", DbType.Int32, value, arithOperator,
+        Me.SetFilter(ViewTableName, "VarietyId", DbType.Int32, value, arithOperator,
                            GenerateFilterDescription("Variety", arithOperator, value),
                            "VarietyId")
       End Set
@@ -453,7 +460,7 @@ Partial Public Class ReportDataFactory
         If mSysArgs Is Nothing Then
           Return Nothing
         Else
-          Return mSysArgs.GetDataTableGroupedByFieldName(ViewTableName, "VarietyId", "Variety")
+          Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(mSysArgs, ViewTableName, "VarietyId", "Variety")
         End If
       End Get
     End Property
@@ -510,7 +517,7 @@ Partial Public Class ReportDataFactory
         Return GetFilterValue(Of String)(ViewTableName, "VarietyCode", Nothing)
       End Get
       Set
-        mSysArgs.SetFilter(ViewTableName, "VarietyCode", DbType.String, value, arithOperator,
+        Me.SetFilter(ViewTableName, "VarietyCode", DbType.String, value, arithOperator,
                            GenerateFilterDescription("Variety Code", arithOperator, value),
                            "VarietyCode")
       End Set
@@ -525,7 +532,7 @@ Partial Public Class ReportDataFactory
         Return GetFilterValue(Of String)(ViewTableName, "VarietyDescription", Nothing)
       End Get
       Set
-        mSysArgs.SetFilter(ViewTableName, "VarietyDescription", DbType.String, value, arithOperator,
+        Me.SetFilter(ViewTableName, "VarietyDescription", DbType.String, value, arithOperator,
                            GenerateFilterDescription("Variety Description", arithOperator, value),
                            "VarietyDescription")
       End Set
@@ -544,7 +551,7 @@ Partial Public Class ReportDataFactory
         Return GetFilterValue(Of Integer)(ViewTableName, "GradeId", Nothing)
       End Get
       Set
-        mSysArgs.SetFilter(ViewTableName, "GradeId", DbType.Int32, value, arithOperator,
+        Me.SetFilter(ViewTableName, "GradeId", DbType.Int32, value, arithOperator,
                            GenerateFilterDescription("Grade", arithOperator, value),
                            "GradeId")
       End Set
@@ -559,7 +566,7 @@ Partial Public Class ReportDataFactory
         If mSysArgs Is Nothing Then
           Return Nothing
         Else
-          Return mSysArgs.GetDataTableGroupedByFieldName(ViewTableName, "GradeId", "Grade")
+          Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(mSysArgs, ViewTableName, "GradeId", "Grade")
         End If
       End Get
     End Property
@@ -616,7 +623,7 @@ Partial Public Class ReportDataFactory
         Return GetFilterValue(Of String)(ViewTableName, "GradeCode", Nothing)
       End Get
       Set
-        mSysArgs.SetFilter(ViewTableName, "GradeCode", DbType.String, value, arithOperator,
+        Me.SetFilter(ViewTableName, "GradeCode", DbType.String, value, arithOperator,
                            GenerateFilterDescription("Grade Code", arithOperator, value),
                            "GradeCode")
       End Set
@@ -631,7 +638,7 @@ Partial Public Class ReportDataFactory
         Return GetFilterValue(Of String)(ViewTableName, "GradeDescription", Nothing)
       End Get
       Set
-        mSysArgs.SetFilter(ViewTableName, "GradeDescription", DbType.String, value, arithOperator,
+        Me.SetFilter(ViewTableName, "GradeDescription", DbType.String, value, arithOperator,
                            GenerateFilterDescription("Grade Description", arithOperator, value),
                            "GradeDescription")
       End Set
@@ -650,7 +657,7 @@ Partial Public Class ReportDataFactory
         Return GetFilterValue(Of Integer)(ViewTableName, "ProduceId", Nothing)
       End Get
       Set
-        mSysArgs.SetFilter(ViewTableName, "ProduceId", DbType.Int32, value, arithOperator,
+        Me.SetFilter(ViewTableName, "ProduceId", DbType.Int32, value, arithOperator,
                            GenerateFilterDescription("Produce", arithOperator, value),
                            "ProduceId")
       End Set
@@ -665,7 +672,7 @@ Partial Public Class ReportDataFactory
         If mSysArgs Is Nothing Then
           Return Nothing
         Else
-          Return mSysArgs.GetDataTableGroupedByFieldName(ViewTableName, "ProduceId", "Produce")
+          Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(mSysArgs, ViewTableName, "ProduceId", "Produce")
         End If
       End Get
     End Property

@@ -117,7 +117,7 @@ Partial Public Class ReportDataFactory
                     Return Nothing
                 End If
                 ' Rows are grouped by the LocationRowId field of this view.
-                Return mSysArgs.GetDataTableGroupedByFieldName(ViewTableName, "LocationRowId", "Location Row")
+                Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(mSysArgs, ViewTableName, "LocationRowId", "Location Row")
             End Get
         End Property
 
@@ -223,7 +223,7 @@ Partial Public Class ReportDataFactory
                     Return Nothing
                 End If
                 ' Rows are grouped by the DespatchID field of this view.
-                Return mSysArgs.GetDataTableGroupedByFieldName(ViewTableName, "DespatchID", "Despatch")
+                Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(mSysArgs, ViewTableName, "DespatchID", "Despatch")
             End Get
         End Property
 

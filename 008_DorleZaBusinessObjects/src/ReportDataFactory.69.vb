@@ -175,7 +175,7 @@ Partial Public Class ReportDataFactory
                 ' A stored string is not an IList, so a single code value takes the scalar branch
                 ' below.
                 If TypeOf Criteria.FieldValue Is IList Then
-                    For Each Val In CType(Criteria.FieldValue, IList)
+                    For Each Val As Object In CType(Criteria.FieldValue, IList)
                         Vals.Add(Val)
                     Next
                 Else
@@ -287,7 +287,7 @@ Partial Public Class ReportDataFactory
                 If Criteria Is Nothing Then Return New List(Of Object)
                 Dim Vals As New List(Of Object)
                 If TypeOf Criteria.FieldValue Is IList Then
-                    For Each Val In CType(Criteria.FieldValue, IList)
+                    For Each Val As Object In CType(Criteria.FieldValue, IList)
                         Vals.Add(Val)
                     Next
                 Else
@@ -354,7 +354,7 @@ Partial Public Class ReportDataFactory
                 If Criteria Is Nothing Then Return New List(Of Object)
                 Dim Vals As New List(Of Object)
                 If TypeOf Criteria.FieldValue Is IList Then
-                    For Each Val In CType(Criteria.FieldValue, IList)
+                    For Each Val As Object In CType(Criteria.FieldValue, IList)
                         Vals.Add(Val)
                     Next
                 Else

@@ -1,3 +1,4 @@
+Imports Torvovia.Core
 Imports DorleZa.DapperObjects
 Imports DorleZa.Models
 Imports Z.BulkOperations

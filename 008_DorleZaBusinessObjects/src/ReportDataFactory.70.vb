@@ -464,7 +464,7 @@ Partial Public Class ReportDataFactory
         Public ReadOnly Property OrderlineFacility_DataSource As DataTable
             Get
                 If (mSysArgs Is Nothing) Then Return Nothing
-                Return mSysArgs.GetDataTableGroupedByFieldName(ViewTableName, FieldNames.OrderlineFacilityId, "Orderline Facility")
+                Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(mSysArgs, ViewTableName, FieldNames.OrderlineFacilityId, "Orderline Facility")
             End Get
         End Property
         ''' <summary>

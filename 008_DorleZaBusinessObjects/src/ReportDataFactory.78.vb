@@ -492,7 +492,7 @@ Partial Public Class ReportDataFactory
         Public ReadOnly Property EmptyContainerType_DataSource() As DataTable
             Get
                 If mSysArgs Is Nothing Then Return Nothing
-                Return mSysArgs.GetDataTableGroupedByFieldName(ViewTableName, "EmptyContainerTypeId", "Empty Container Type")
+                Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(mSysArgs, ViewTableName, "EmptyContainerTypeId", "Empty Container Type")
             End Get
         End Property
 

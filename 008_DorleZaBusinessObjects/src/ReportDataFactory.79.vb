@@ -588,6 +588,10 @@ Partial Public Class ReportDataFactory
     ''' Criteria on vw_ServiceInvoiceReport. All members pass this view name.
     ''' </summary>
     Public Const ViewTableName As String = "vw_ServiceInvoiceReport"
+    ''' <summary>
+    ''' Goes before a view column name in the filters and their descriptions; the view's columns take none.
+    ''' </summary>
+    Public Const DBFieldPrefix As String = ""
 
     Public Sub New()
     End Sub

@@ -67,7 +67,7 @@ Partial Public Class ReportDataFactory
                     ' Elements are copied into a new list, so adding to or removing from the
                     ' returned list does not change the stored filter. Assign the property or call
                     ' SetVarietyIds to change it.
-                    For Each val In CType(filterParm.FieldValue, IList)
+                    For Each val As Object In CType(filterParm.FieldValue, IList)
                         returnVal.Add(val)
                     Next
                 Else
@@ -173,7 +173,7 @@ Partial Public Class ReportDataFactory
                 If filterParm Is Nothing Then Return New List(Of Object)
                 Dim returnVal As New List(Of Object)
                 If TypeOf filterParm.FieldValue Is IList Then
-                    For Each val In CType(filterParm.FieldValue, IList)
+                    For Each val As Object In CType(filterParm.FieldValue, IList)
                         returnVal.Add(val)
                     Next
                 Else
@@ -259,7 +259,7 @@ Partial Public Class ReportDataFactory
                 If filterParm Is Nothing Then Return New List(Of Object)
                 Dim returnVal As New List(Of Object)
                 If TypeOf filterParm.FieldValue Is IList Then
-                    For Each val In CType(filterParm.FieldValue, IList)
+                    For Each val As Object In CType(filterParm.FieldValue, IList)
                         returnVal.Add(val)
                     Next
                 Else
@@ -345,7 +345,7 @@ Partial Public Class ReportDataFactory
                 If filterParm Is Nothing Then Return New List(Of Object)
                 Dim returnVal As New List(Of Object)
                 If TypeOf filterParm.FieldValue Is IList Then
-                    For Each val In CType(filterParm.FieldValue, IList)
+                    For Each val As Object In CType(filterParm.FieldValue, IList)
                         returnVal.Add(val)
                     Next
                 Else
@@ -434,7 +434,7 @@ Partial Public Class ReportDataFactory
                 If filterParm Is Nothing Then Return New List(Of Object)
                 Dim returnVal As New List(Of Object)
                 If TypeOf filterParm.FieldValue Is IList Then
-                    For Each val In CType(filterParm.FieldValue, IList)
+                    For Each val As Object In CType(filterParm.FieldValue, IList)
                         returnVal.Add(val)
                     Next
                 Else
@@ -521,7 +521,7 @@ Partial Public Class ReportDataFactory
                 If filterParm Is Nothing Then Return New List(Of Object)
                 Dim returnVal As New List(Of Object)
                 If TypeOf filterParm.FieldValue Is IList Then
-                    For Each val In CType(filterParm.FieldValue, IList)
+                    For Each val As Object In CType(filterParm.FieldValue, IList)
                         returnVal.Add(val)
                     Next
                 Else

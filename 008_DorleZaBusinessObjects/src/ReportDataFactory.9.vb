@@ -169,7 +169,7 @@ Partial Public Class ReportDataFactory
         ElseIf showPalletIndicators Then
             'Get the Columns for the PalletIndicatorType
             Dim palletIndicatorTypeFiltersArgs = New PalletIndicatorType.FilterArguments
-            palletIndicatorTypeFiltersArgs(">") = 0
+            palletIndicatorTypeFiltersArgs.Id(">") = 0
             Dim dtPalletIndicatorType As DataTable = New PalletIndicatorType(sysArgs).FetchList(palletIndicatorTypeFiltersArgs)
 
             ' With no indicator types, the indicator strings stay empty and their tokens are

@@ -249,7 +249,7 @@ Partial Public Class ReportDataFactory
 
                 If mSysArgs Is Nothing Then Return Nothing
 
-                Return mSysArgs.GetDataTableGroupedByFieldName(tn1, fn1, d1)
+                Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(mSysArgs, tn1, fn1, d1)
             End Get
         End Property
         ''' <summary>

@@ -346,7 +346,7 @@ Partial Public Class ReportDataFactory
         ' Returns Nothing until mSysArgs is set, so anything bound to this must allow a missing
         ' data source. Rows are grouped by PackPickingMethodId under the "Pack Picking Method"
         ' label.
-        Return If(mSysArgs Is Nothing, Nothing, mSysArgs.GetDataTableGroupedByFieldName(ViewTableName, "PackPickingMethodId", "Pack Picking Method"))
+        Return If(mSysArgs Is Nothing, Nothing, Torvovia.Core.Data.GetDataTableGroupedByFieldName(mSysArgs, ViewTableName, "PackPickingMethodId", "Pack Picking Method"))
       End Get
     End Property
   End Class

@@ -393,7 +393,7 @@ Partial Public Class SecurityStorage
     Public Function GetIdByCode(ByVal value As String) As Integer
         'IMPORTANT__Assumption: GenericSelectControl--available for inheritted classes only--generally expects the ValueMember and ID 
         '   to be type Integer. (GetIdByCode is available for inhinetted classes only).
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 
     Public Overrides Function GetFieldNames() As String()

@@ -457,7 +457,7 @@ Public Class ShippingCompany
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function GetIdByCode(ByVal value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
 
     End Function
 

@@ -240,7 +240,7 @@ Public Class StockTakeGroup
 
 #Region "Properties"
 
-    Public Overrides Property ID() As Object
+    Public Overrides Property ID() As Object Implements DorleZa.Interfaces.IFileImportObjectValidator.ID
         Get
             ' A DBNull id is returned as 0, so callers test for 0 rather than DBNull.
             ' OpenRecord and DeleteRecord refuse 0.

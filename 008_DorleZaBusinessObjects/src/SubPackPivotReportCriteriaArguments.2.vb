@@ -147,7 +147,7 @@ Partial Public Class ReportDataFactory
         If mSysArgs Is Nothing Then
           Return Nothing
         Else
-          Return mSysArgs.GetDataTableGroupedByFieldName(ViewTableName, "PackHandlingUnitId", "Pack Handling Unit")
+          Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(mSysArgs, ViewTableName, "PackHandlingUnitId", "Pack Handling Unit")
         End If
       End Get
     End Property

@@ -208,13 +208,13 @@ Public Class SubVariety
         End Get
     End Property
 
-    Public Overrides ReadOnly Property FindMember() As String
+    Public Overrides ReadOnly Property FindMember() As String Implements ICharacteristicType.FindMember
         Get
             Return "SubVarietyCode"
         End Get
     End Property
 
-    Public Overrides ReadOnly Property PrimaryKeyFieldName() As String
+    Public Overrides ReadOnly Property PrimaryKeyFieldName() As String Implements ICharacteristicType.PrimaryKeyId
         Get
             Return "SubVarietyId"
         End Get
@@ -229,7 +229,7 @@ Public Class SubVariety
             Return DISPLAY_FIELDNAME
         End Get
     End Property
-    Public Overrides ReadOnly Property TableName() As String
+    Public Overrides ReadOnly Property TableName() As String Implements ICharacteristicType.TableName
         Get
             Return TABLE_NAME
         End Get
@@ -275,7 +275,7 @@ Public Class SubVariety
     RadPropertyKey(TABLE_NAME, DISPLAY_FIELDNAME),
     StringLength(50),
     Required(ErrorMessage:="Description is required")>
-    Public Property DescriptionField() As String
+    Public Property DescriptionField() As String Implements ICharacteristicType.DescriptionField
         Get
             Return CStr(mDataRow(DISPLAY_FIELDNAME))
         End Get
@@ -475,7 +475,7 @@ Public Class SubVariety
     ''' <summary>
     ''' Open a SubVariety record
     ''' </summary>
-    Public Overrides Function OpenRecord(ByVal value As Object) As IMethodResult
+    Public Overrides Function OpenRecord(ByVal value As Object) As IMethodResult Implements ICharacteristicType.OpenRecord
         ' A value that converts to 0 fails without a query, since 0 is the id of an unsaved
         ' record.
         If CInt(value) = Nothing Then
@@ -968,7 +968,7 @@ Public Class SubVariety
 
     End Function
 
-    Public Overrides Function FetchListForComboControl() As DataTable
+    Public Overrides Function FetchListForComboControl() As DataTable Implements ICharacteristicType.FetchListForComboControl
 
         Return FetchListForComboControl(New SubVariety.FilterArguments)
     End Function

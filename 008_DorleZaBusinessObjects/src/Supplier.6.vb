@@ -369,14 +369,14 @@ Partial Public Class Supplier
            End Using
        End Function
 
-       Public Overrides ReadOnly Property FindMember As String
+       Public Overrides ReadOnly Property FindMember As String Implements ICharacteristicType.FindMember
            Get
                ' Lookups by find member search SupplierCode, not the description.
                Return "SupplierCode"
            End Get
        End Property
 
-       Public Overrides ReadOnly Property PrimaryKeyFieldName As String
+       Public Overrides ReadOnly Property PrimaryKeyFieldName As String Implements ICharacteristicType.PrimaryKeyId
            Get
                ' This must match the key column added in mDataTableInit and the column read in
                ' RecordData.
@@ -384,7 +384,7 @@ Partial Public Class Supplier
            End Get
        End Property
 
-       Public Overrides ReadOnly Property TableName As String
+       Public Overrides ReadOnly Property TableName As String Implements ICharacteristicType.TableName
            Get
                Return TABLE_NAME
            End Get

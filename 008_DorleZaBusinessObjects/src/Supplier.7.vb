@@ -10,7 +10,7 @@ Partial Public Class Supplier
     ''' </summary>
     <Torvovia.Interfaces.RadPropertyKey("[dbo].[Supplier]", "SupplierDescription"), DisplayName("Description"), System.ComponentModel.DataAnnotations.Required(ErrorMessage:="Description is required"),
        StringLength(100)>
-    Public Property DescriptionField As String
+    Public Property DescriptionField As String Implements Interfaces.ICharacteristicType.DescriptionField
         Get
             Return mDataRow(DISPLAY_FIELDNAME)
         End Get
@@ -25,7 +25,7 @@ Partial Public Class Supplier
     ''' Opens record for a given Id. Overrides the base method, as for comboSupplier controls the text
     ''' to is left display unchanged if it fails to find a record and this is not acceptable.
     ''' </summary>
-    Public Overrides Function OpenRecord(ByVal value) As Torvovia.Interfaces.IMethodResult
+    Public Overrides Function OpenRecord(ByVal value) As Torvovia.Interfaces.IMethodResult Implements Interfaces.ICharacteristicType.OpenRecord
         ' The value is untyped. An id of 0 is treated as "not specified" and returns a Failed
         ' result instead of running a query. Callers must check the status, because no exception
         ' is thrown.
@@ -42,7 +42,7 @@ Partial Public Class Supplier
         End If
     End Function
 
-    Public Overrides Function FetchListForComboControl() As DataTable
+    Public Overrides Function FetchListForComboControl() As DataTable Implements Interfaces.ICharacteristicType.FetchListForComboControl
         ' Passes a fresh FilterArguments with no filters set.
         Return FetchListForComboControl(New FilterArguments)
     End Function

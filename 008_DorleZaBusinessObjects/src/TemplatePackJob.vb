@@ -1554,7 +1554,7 @@ Partial Public Class TemplatePackJob
     ''' </summary>
     ''' <remarks></remarks>
     Public Function GetIdByCode(ByVal value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 
 

@@ -197,7 +197,7 @@ Partial Public Class TransPack
     ''' This property always returns Nothing, the minimum Date value, and the setter discards
     ''' its input. No deleted date is kept on this record.
     ''' </summary>
-    Public Property DeletedDate As Date Implements IBulkTransactionClass.DeletedDate
+    Public Property DeletedDate As Date
         Get
             Return Nothing
         End Get

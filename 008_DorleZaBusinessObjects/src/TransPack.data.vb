@@ -213,7 +213,7 @@ Partial Public Class TransPack
     ''' allowed, and an empty value fails the Required check.
     ''' </summary>
     <System.ComponentModel.DisplayName("Pack Number"), RadPropertyKey("[dbo].[TransPack]", "PackNumber"), System.ComponentModel.DataAnnotations.StringLength(8), System.ComponentModel.DataAnnotations.Required(ErrorMessage:="Pack Number is required")> _
-   Public Property LookupField() As String
+   Public Property LookupField() As String Implements DorleZa.Interfaces.IBulkTransactionClass.LookupField
         Get
             Return mDataRow("PackNumber")
         End Get
@@ -375,15 +375,15 @@ Partial Public Class TransPack
         ' Despatch and DespatchReversed may have no pack, so they are exempt from the pack ID
         ' check. All other types need a non-zero PackId.
         If PackId = 0 AndAlso _
-           TransTypeId <> DorleZa.Interfaces.TransType.Despatch AndAlso _
-           TransTypeId <> DorleZa.Interfaces.TransType.DespatchReversed Then
+           TransTypeId <> DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.Despatch AndAlso _
+           TransTypeId <> DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.DespatchReversed Then
 
             validationErrors.Add(New ValidateRecordResult("PackID", "Pack must be specified."))
         End If
         ' The same two despatch types are exempt from needing a pack number.
         If String.IsNullOrEmpty(LookupField) AndAlso _
-           TransTypeId <> DorleZa.Interfaces.TransType.Despatch AndAlso _
-           TransTypeId <> DorleZa.Interfaces.TransType.DespatchReversed Then
+           TransTypeId <> DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.Despatch AndAlso _
+           TransTypeId <> DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.DespatchReversed Then
 
             validationErrors.Add(New ValidateRecordResult("PackNumber", "Pack Number must be specified."))
         End If
@@ -391,20 +391,20 @@ Partial Public Class TransPack
         ' Types not listed below get no checks beyond the common ones above.
         Select Case TransTypeId
 
-            Case DorleZa.Interfaces.TransType.PackPack
+            Case DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.PackPack
                 If PackStatusId = 0 Then
                     validationErrors.Add(New ValidateRecordResult("PackStatusID", "Status must be specified."))
                 End If
 
-            Case DorleZa.Interfaces.TransType.Pick, _
-                 DorleZa.Interfaces.TransType.PickReversed, _
-                 DorleZa.Interfaces.TransType.Deselect, _
-                 DorleZa.Interfaces.TransType.ReworkRemoveFromPackrun, _
-                 DorleZa.Interfaces.TransType.PickDiscarded, _
-                 DorleZa.Interfaces.TransType.ReworkRemoveFromPackrunDiscarded, _
-                 DorleZa.Interfaces.TransType.ReworkRemoveFromPackrunLeftInField, _
-                 DorleZa.Interfaces.TransType.DirectToStock, _
-                 DorleZa.Interfaces.TransType.DirectToStockReversed
+            Case DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.Pick, _
+                 DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.PickReversed, _
+                 DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.Deselect, _
+                 DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.ReworkRemoveFromPackrun, _
+                 DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.PickDiscarded, _
+                 DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.ReworkRemoveFromPackrunDiscarded, _
+                 DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.ReworkRemoveFromPackrunLeftInField, _
+                 DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.DirectToStock, _
+                 DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.DirectToStockReversed
 
                 If PlantingId = 0 Then
                     validationErrors.Add(New ValidateRecordResult("PlantingID", "Planting must be specified."))
@@ -428,7 +428,7 @@ Partial Public Class TransPack
                     validationErrors.Add(New ValidateRecordResult("PackJobID", "Pack Job must be specified."))
                 End If
                 ' Within this group, only PickDiscarded also needs a reason for loss.
-                If TransTypeId = DorleZa.Interfaces.TransType.PickDiscarded AndAlso ReasonForLossId = 0 Then
+                If TransTypeId = DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.PickDiscarded AndAlso ReasonForLossId = 0 Then
                     validationErrors.Add(New ValidateRecordResult("ReasonForLossID", "Reason for Loss must be specified."))
                 End If
                 If BatchId = 0 Then
@@ -438,11 +438,11 @@ Partial Public Class TransPack
                     validationErrors.Add(New ValidateRecordResult("FacilityId", "Facility must be specified."))
                 End If
 
-            Case DorleZa.Interfaces.TransType.Despatch, _
-                DorleZa.Interfaces.TransType.DespatchReversed, _
-                DorleZa.Interfaces.TransType.DespatchVoucher, _
-                DorleZa.Interfaces.TransType.ChangeDespatchStatus, _
-                DorleZa.Interfaces.TransType.DespatchChanged
+            Case DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.Despatch, _
+                DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.DespatchReversed, _
+                DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.DespatchVoucher, _
+                DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.ChangeDespatchStatus, _
+                DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.DespatchChanged
                 If String.IsNullOrEmpty(DespatchRef) Then
                     validationErrors.Add(New ValidateRecordResult("DespatchRef", "Despatch Ref must be specified."))
                 End If
@@ -462,19 +462,19 @@ Partial Public Class TransPack
                     validationErrors.Add(New ValidateRecordResult("CustomerId", "Customer must be specified."))
                 End If
 
-            Case DorleZa.Interfaces.TransType.FromPurchases
+            Case DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.FromPurchases
                 If InwardsReceiptId = 0 Then
                     validationErrors.Add(New ValidateRecordResult("InwardsReceiptId", "Inwards Receipt must be specified."))
                 End If
 
-            Case DorleZa.Interfaces.TransType.CreditReceived, _
-                DorleZa.Interfaces.TransType.CreditReceivedReversed
+            Case DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.CreditReceived, _
+                DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.CreditReceivedReversed
                 If CreditNoteId = 0 Then
                     validationErrors.Add(New ValidateRecordResult("CreditNoteId", "Credit Note must be specified."))
                 End If
 
-            Case DorleZa.Interfaces.TransType.ReworkRunPackCreatedPositive, _
-                 DorleZa.Interfaces.TransType.ReworkRunPackCreatedNegative
+            Case DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.ReworkRunPackCreatedPositive, _
+                 DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.ReworkRunPackCreatedNegative
                 If ReworkRunPackId = 0 Then
                     validationErrors.Add(New ValidateRecordResult("ReworkRunPackId", "Rework Run Pack must be specified."))
                 End If
@@ -492,7 +492,7 @@ Partial Public Class TransPack
                     validationErrors.Add(New ValidateRecordResult("PackrunChargeTypeId", "Packrun Charge Type must be specified."))
                 End If
 
-            Case DorleZa.Interfaces.TransType.PackagingAdjusted
+            Case DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.PackagingAdjusted
                 ' Zero and negative weights are both rejected.
                 If Me.Weight <= 0 Then
                     validationErrors.Add(New ValidateRecordResult("Weight", "Pack weight must be greater than zero."))
@@ -500,21 +500,21 @@ Partial Public Class TransPack
 
             ' These types are listed only for reference. They get no extra checks, the same as any
             ' unlisted type.
-            Case DorleZa.Interfaces.TransType.TransPack1to1
-            Case DorleZa.Interfaces.TransType.Tip1to1Adjustment
-            Case DorleZa.Interfaces.TransType.TippedOut
-            Case DorleZa.Interfaces.TransType.FromFilling
-            Case DorleZa.Interfaces.TransType.FromFillingReversed
-            Case DorleZa.Interfaces.TransType.ToWashing
-            Case DorleZa.Interfaces.TransType.ToWashingReversed
-            Case DorleZa.Interfaces.TransType.FromWashing
-            Case DorleZa.Interfaces.TransType.FromWashingReversed
-            Case DorleZa.Interfaces.TransType.CreditAdjustment
-            Case DorleZa.Interfaces.TransType.CreditAdjustmentReversed
-            Case DorleZa.Interfaces.TransType.AdjustToBatch
-            Case DorleZa.Interfaces.TransType.AdjustToInwards
-            Case DorleZa.Interfaces.TransType.AdjustToPricing
-            Case DorleZa.Interfaces.TransType.AdjustToFromContract
+            Case DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.TransPack1to1
+            Case DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.Tip1to1Adjustment
+            Case DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.TippedOut
+            Case DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.FromFilling
+            Case DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.FromFillingReversed
+            Case DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.ToWashing
+            Case DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.ToWashingReversed
+            Case DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.FromWashing
+            Case DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.FromWashingReversed
+            Case DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.CreditAdjustment
+            Case DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.CreditAdjustmentReversed
+            Case DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.AdjustToBatch
+            Case DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.AdjustToInwards
+            Case DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.AdjustToPricing
+            Case DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.AdjustToFromContract
         End Select
 
         Return validationErrors

@@ -186,7 +186,7 @@ Partial Public Class TransPack
 
     Private _productIssueId As Integer
 
-    Public Property ProductIssueId As Integer Implements Interfaces.IBulkTransactionClass.ProductIssueId
+    Public Property ProductIssueId As Integer
         Get
             Return _productIssueId
         End Get
@@ -197,7 +197,7 @@ Partial Public Class TransPack
 
     Private _productIssueLineId As Integer
 
-    Public Property ProductIssueLineId As Integer Implements Interfaces.IBulkTransactionClass.ProductIssueLineId
+    Public Property ProductIssueLineId As Integer
         Get
             Return _productIssueLineId
         End Get
@@ -316,7 +316,7 @@ Partial Public Class TransPack
     End Function
 
     Private _NewPlantingId As Integer
-    Public Property NewPlantingId As Integer Implements Interfaces.IBulkTransactionClass.NewPlantingId
+    Public Property NewPlantingId As Integer
         Get
             Return _NewPlantingId
         End Get
@@ -369,7 +369,7 @@ Partial Public Class TransPack
     ''' Zero means no override is set. In that case the value comes from the header, which may open
     ''' the header record from the database.
     ''' </summary>
-    Public Shadows Property TransTypeId As Integer Implements Interfaces.IBulkTransactionClass.TransTypeId
+    Public Shadows Property TransTypeId As Integer
         Get
             If _transTypeId = 0 Then
                 Return CInt(Me.TransHeader.TransTypeId)

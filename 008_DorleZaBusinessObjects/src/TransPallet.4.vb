@@ -130,7 +130,7 @@ Partial Public Class TransPallet
             .ClearFilterParameters()
             ' The default indexer sets the equality condition on the record key. CInt throws if
             ' OldId cannot be converted to an integer.
-            filterArgs("=") = CInt(OldId)
+            filterArgs.Id("=") = CInt(OldId)
             .ConcurTimeStamp("=") = ConcurTimeStamp
         End With
         Return IsTimeStampCurrent(filterArgs)
@@ -193,7 +193,7 @@ Partial Public Class TransPallet
                     Dim filterArgs As New FilterArguments
                     With filterArgs
                         .ClearFilterParameters()
-                        filterArgs("=") = CInt(value)
+                        filterArgs.Id("=") = CInt(value)
                     End With
                     ' The command runs inside mDbTransaction, and the Using block disposes it even
                     ' when execution throws.

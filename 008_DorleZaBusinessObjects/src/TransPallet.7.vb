@@ -312,7 +312,7 @@ Partial Public Class TransPallet
     <DisplayName("Pallet Number"), RadPropertyKey("[dbo].[TransPallet]", "PalletNumber")>
     <StringLength(8)>
     <Required(ErrorMessage:="Pallet Number is required")>
-    Public Property LookupField As String
+    Public Property LookupField As String Implements IBulkTransactionClass.LookupField
         Get
             ' CStr would throw on DBNull. The empty-string default and the trimming setter keep a
             ' string in the column.

@@ -146,7 +146,7 @@ Partial Public Class TransPallet
         End Set
     End Property
 
-    Public ReadOnly Property BroadcastClass() As Boolean
+    Public ReadOnly Property BroadcastClass() As Boolean Implements IBulkTransactionClass.BroadcastClass
         Get
             Return False
         End Get

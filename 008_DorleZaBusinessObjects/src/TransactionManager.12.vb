@@ -161,9 +161,9 @@ Partial Public Class TransactionManager
         Next
         ' update the pack id in trans pack
         For Each transPack In processObjects.TransHeader.TransPack
-            ' The match is on UniqueIDValue against PackNumber and scans the whole list for each
+            ' The match is on LookupField against PackNumber and scans the whole list for each
             ' TransPack. If no pack matches, FirstOrDefault is Nothing and reading ID throws.
-            transPack.PackId = CInt(bulkObjectsToInsert.Where(Function(p) p.UniqueIDValue = transPack.PackNumber).FirstOrDefault.ID)
+            transPack.PackId = CInt(bulkObjectsToInsert.Where(Function(p) p.LookupField = transPack.PackNumber).FirstOrDefault.ID)
             transPack.TransHeaderId = CInt(processObjects.TransHeader.ID)
         Next
 

@@ -285,7 +285,7 @@ Partial Public Class TransactionManager
         ' A credit note inserts its credit pallets and credit packs; any other transaction type
         ' removes them with a delete.
         Dim bulkOperationType As BulkTransactionManager.BulkTransactionType
-        bulkOperationType = If(processObjects.TransHeader.TransTypeId = TransTypeIndex.CreditNote,
+        bulkOperationType = If(processObjects.TransHeader.TransTypeId = DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.CreditNote,
                                                 BulkTransactionManager.BulkTransactionType.Insert,
                                                 BulkTransactionManager.BulkTransactionType.Delete)
 
@@ -342,7 +342,7 @@ Partial Public Class TransactionManager
 
         bulkOperations = Nothing
 
-        If processObjects.TransHeader.TransTypeId = TransTypeIndex.CreditNote Then
+        If processObjects.TransHeader.TransTypeId = DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.CreditNote Then
             processObjects.CreditNote.Total += transactionTotal
         Else
             processObjects.CreditNote.Total -= transactionTotal
@@ -398,7 +398,7 @@ Partial Public Class TransactionManager
 
         With creditPallet
 
-            If processObjects.TransHeader.TransTypeId = TransTypeIndex.CreditNote Then
+            If processObjects.TransHeader.TransTypeId = DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.CreditNote Then
                 .AddNew()
                 .PalletId = transPallet.PalletId
                 .CreditNoteId = transPallet.CreditNoteId
@@ -480,7 +480,7 @@ Partial Public Class TransactionManager
             Dim rate As Decimal = transPack.First.CreditRate
             Dim quantityToAdd As Integer = transPack.Count
 
-            If processObjects.TransHeader.TransTypeId = TransTypeIndex.CreditNote Then
+            If processObjects.TransHeader.TransTypeId = DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.CreditNote Then
                 If rtn.Result = IMethodResult.MethodResultStatus.Success Then
                     rate = .Rate
                 Else
@@ -586,7 +586,7 @@ Partial Public Class TransactionManager
 
             Dim rate As Decimal = transPack.CreditRate
 
-            If processObjects.TransHeader.TransTypeId = TransTypeIndex.CreditNote Then
+            If processObjects.TransHeader.TransTypeId = DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.CreditNote Then
 
                 .AddNew()
                 .PackId = transPack.PackId

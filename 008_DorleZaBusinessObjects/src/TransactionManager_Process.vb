@@ -64,11 +64,11 @@ Partial Public Class TransactionManager
             End If
         Next
         ' Runs after the pack insert so each pack has its ID. Trans packs are matched to packs by
-        ' Identifier. If no pack shares the Identifier, FirstOrDefault returns Nothing and reading
+        ' LookupField. If no pack shares the LookupField, FirstOrDefault returns Nothing and reading
         ' ID throws.
         For Each ehb In processObjects.TransHeader.TransPack
             Dim i = ehb
-            ehb.PackId = l_Packs.Where(Function(o) o.Identifier = i.Identifier).FirstOrDefault().ID
+            ehb.PackId = l_Packs.Where(Function(o) o.LookupField = i.LookupField).FirstOrDefault().ID
         Next
         ' Trans packs are inserted only after PackId is set on each one.
         l_ReturnValue = l_BulkManager.Process(processObjects.TransHeader.TransPack, BulkTransactionManager.BulkTransactionType.Insert, True)
@@ -177,7 +177,7 @@ Partial Public Class TransactionManager
 
         For Each ehb In processObjects.TransHeader.TransPack
             Dim i = ehb
-            ehb.PackId = l_Packs.Where(Function(o) o.Identifier = i.Identifier).FirstOrDefault().ID
+            ehb.PackId = l_Packs.Where(Function(o) o.LookupField = i.LookupField).FirstOrDefault().ID
         Next
 
         l_ReturnValue = l_BulkManager.Process(processObjects.TransHeader.TransPack, BulkTransactionManager.BulkTransactionType.Insert, True)

@@ -89,7 +89,7 @@ Public Class Variety
         Return sReturn
     End Function
 
-    Public ReadOnly Property DisplayClassName As String
+    Public ReadOnly Property DisplayClassName As String Implements ICharacteristicType.DisplayClassName
         Get
             Return ClassNameToText
         End Get
@@ -532,7 +532,7 @@ Public Class Variety
     End Sub
 
     Public Function GetIdByCode(ByVal value As String) As Integer
-        Return GetIdByCode(Of Integer)(value)
+        Return MyBase.GetIdByCode(Of Integer)(value)
     End Function
 
     Public Overrides Function GetFieldNames() As String()
@@ -1649,7 +1649,7 @@ Public Class Variety
         End Set
     End Property
 
-    Public Property DescriptionField As String Implements IFileImportObjectValidator.Description
+    Public Property DescriptionField As String Implements ICharacteristicType.DescriptionField
         Get
             Return VarietyDescription
         End Get
@@ -1975,7 +1975,7 @@ INNER JOIN Produce ON Variety.ProduceId = Produce.ProduceId"
     ''' parentCode, and this instance is opened by produce id plus code, so on success it holds the
     ''' matched record. Every failure comes back as ReadError, not as an exception.
     ''' </summary>
-    Public Function ValidateRecordForImport(ByRef code As String, ByVal parentCode As String, ByVal requiredField As Boolean) As IMethodResult Implements ICharacteristicType.ValidateRecordForImport
+    Public Function ValidateRecordForImport(ByRef code As String, ByVal parentCode As String, ByVal requiredField As Boolean) As IMethodResult Implements IFileImportObjectValidator.ValidateRecordForImport
         Try
             Dim result = FileImportGenericObjectValidator.ValidateObjectCode(code, requiredField)
             If result.Result = IMethodResult.MethodResultStatus.InvalidArgument Then

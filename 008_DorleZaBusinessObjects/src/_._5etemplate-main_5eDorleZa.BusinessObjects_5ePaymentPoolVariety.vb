@@ -221,8 +221,7 @@ Public Class PaymentPoolVariety
      <Required(ErrorMessage:="Variety is required")> _
      <UIHint("DDLVarietys")> _
      <RadListFilterAttribute(True)> _
-     Public Property VarietyId() As Integer _
-         Implements Interfaces.IPaymentPoolAttribute.AttributeId
+     Public Property VarietyId() As Integer
         Get
             Return mDataRow("VarietyId")
         End Get
@@ -1571,8 +1570,7 @@ Public Class PaymentPoolVariety
     End Sub
 
     ''' <summary>
-    ''' Tells IPaymentPoolAttribute callers which column holds the attribute. The VarietyId property
-    ''' implements AttributeId.
+    ''' Tells IPaymentPoolAttribute callers which column holds the attribute.
     ''' </summary>
     Public ReadOnly Property AttributeIdFieldName As String Implements Interfaces.IPaymentPoolAttribute.AttributeIdFieldName
         Get

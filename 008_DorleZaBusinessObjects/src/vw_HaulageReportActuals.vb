@@ -152,7 +152,7 @@ Partial Public Class vw_HaulageReportActuals
         WriteOnly Property OrderTypeIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
 
             Set(value As List(Of Integer))
-                SetFilter(tableName:=TABLE_NAME, fieldName:="OrderTypeId", dbType:=DbType.Int32, value:=value, arithOperator:=arithOperator, overrideFieldName:="OrderTypeIds", overrideTableName:="OrderTypeIds")
+                SetFilter(tableName:=TABLE_NAME, fieldName:="OrderTypeId", dataType:=DbType.Int32, value:=value, arithOperator:=arithOperator, parameterName:="OrderTypeIds", description:="OrderTypeIds")
             End Set
         End Property
 
@@ -263,7 +263,7 @@ Partial Public Class vw_HaulageReportActuals
         WriteOnly Property CustomerIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
 
             Set(value As List(Of Integer))
-                SetFilter(tableName:=TABLE_NAME, fieldName:="CustomerID", dbType:=DbType.Int32, value:=value, arithOperator:=arithOperator, overrideFieldName:="CustomerIds", overrideTableName:="CustomerIds")
+                SetFilter(tableName:=TABLE_NAME, fieldName:="CustomerID", dataType:=DbType.Int32, value:=value, arithOperator:=arithOperator, parameterName:="CustomerIds", description:="CustomerIds")
             End Set
         End Property
 
@@ -280,7 +280,7 @@ Partial Public Class vw_HaulageReportActuals
         WriteOnly Property TransportCompanyIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
 
             Set(value As List(Of Integer))
-                SetFilter(tableName:=TABLE_NAME, fieldName:="TransportCompanyId", dbType:=DbType.Int32, value:=value, arithOperator:=arithOperator, overrideFieldName:="TransportCompanyIds", overrideTableName:="TransportCompanyIds")
+                SetFilter(tableName:=TABLE_NAME, fieldName:="TransportCompanyId", dataType:=DbType.Int32, value:=value, arithOperator:=arithOperator, parameterName:="TransportCompanyIds", description:="TransportCompanyIds")
             End Set
         End Property
 
@@ -297,7 +297,7 @@ Partial Public Class vw_HaulageReportActuals
         WriteOnly Property DespatchIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
 
             Set(value As List(Of Integer))
-                SetFilter(tableName:=TABLE_NAME, fieldName:="DespatchID", dbType:=DbType.Int32, value:=value, arithOperator:=arithOperator, overrideFieldName:="DespatchIds", overrideTableName:="DespatchIds")
+                SetFilter(tableName:=TABLE_NAME, fieldName:="DespatchID", dataType:=DbType.Int32, value:=value, arithOperator:=arithOperator, parameterName:="DespatchIds", description:="DespatchIds")
             End Set
         End Property
 
@@ -314,7 +314,7 @@ Partial Public Class vw_HaulageReportActuals
         WriteOnly Property OrderIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
 
             Set(value As List(Of Integer))
-                SetFilter(tableName:=TABLE_NAME, fieldName:="OrderID", dbType:=DbType.Int32, value:=value, arithOperator:=arithOperator, overrideFieldName:="OrderIds", overrideTableName:="OrderIds")
+                SetFilter(tableName:=TABLE_NAME, fieldName:="OrderID", dataType:=DbType.Int32, value:=value, arithOperator:=arithOperator, parameterName:="OrderIds", description:="OrderIds")
             End Set
         End Property
 
@@ -331,7 +331,7 @@ Partial Public Class vw_HaulageReportActuals
         WriteOnly Property FacilityIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
 
             Set(value As List(Of Integer))
-                SetFilter(tableName:=TABLE_NAME, fieldName:="FacilityId", dbType:=DbType.Int32, value:=value, arithOperator:=arithOperator, overrideFieldName:="FacilityIds", overrideTableName:="FacilityIds")
+                SetFilter(tableName:=TABLE_NAME, fieldName:="FacilityId", dataType:=DbType.Int32, value:=value, arithOperator:=arithOperator, parameterName:="FacilityIds", description:="FacilityIds")
             End Set
         End Property
 
@@ -422,7 +422,7 @@ Partial Public Class vw_HaulageReportActuals
         WriteOnly Property ProduceIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
 
             Set(value As List(Of Integer))
-                SetFilter(tableName:=TABLE_NAME, fieldName:="ProduceId", dbType:=DbType.Int32, value:=value, arithOperator:=arithOperator, overrideFieldName:="ProduceIds", overrideTableName:="ProduceIds")
+                SetFilter(tableName:=TABLE_NAME, fieldName:="ProduceId", dataType:=DbType.Int32, value:=value, arithOperator:=arithOperator, parameterName:="ProduceIds", description:="ProduceIds")
             End Set
         End Property
 
@@ -439,7 +439,7 @@ Partial Public Class vw_HaulageReportActuals
         WriteOnly Property VarietyIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
 
             Set(value As List(Of Integer))
-                SetFilter(tableName:=TABLE_NAME, fieldName:="VarietyId", dbType:=DbType.Int32, value:=value, arithOperator:=arithOperator, overrideFieldName:="VarietyIds", overrideTableName:="VarietyIds")
+                SetFilter(tableName:=TABLE_NAME, fieldName:="VarietyId", dataType:=DbType.Int32, value:=value, arithOperator:=arithOperator, parameterName:="VarietyIds", description:="VarietyIds")
             End Set
         End Property
 
@@ -466,7 +466,7 @@ Partial Public Class vw_HaulageReportActuals
         WriteOnly Property DestinationFacilityIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
 
             Set(value As List(Of Integer))
-                SetFilter(tableName:=TABLE_NAME, fieldName:="DestinationFacilityId", dbType:=DbType.Int32, value:=value, arithOperator:=arithOperator, overrideFieldName:="DestinationFacilityIds", overrideTableName:="DestinationFacilityIds")
+                SetFilter(tableName:=TABLE_NAME, fieldName:="DestinationFacilityId", dataType:=DbType.Int32, value:=value, arithOperator:=arithOperator, parameterName:="DestinationFacilityIds", description:="DestinationFacilityIds")
             End Set
         End Property
 

@@ -55,7 +55,7 @@ Partial Public Class vw_PalletReportServerMode
       ' This filters the same LocationRoomId column as the single-id property. The plural name
       ' goes in as both alias1 and alias2, which keeps it apart from the single-id key. Every
       ' other "…Ids" property below copies this pattern, with its own column and plural name.
-      SetFilter(TABLE_NAME, "LocationRoomId", DbType.Int32, value, arithOperator, alias1:="LocationRoomIds", alias2:="LocationRoomIds")
+      SetFilter(TABLE_NAME, "LocationRoomId", DbType.Int32, value, arithOperator, description:="LocationRoomIds", parameterName:="LocationRoomIds")
     End Set
   End Property
   ''' <summary>
@@ -91,7 +91,7 @@ Partial Public Class vw_PalletReportServerMode
   ''' </summary>
   Public WriteOnly Property LocationRowIds(Optional ByVal arithOperator As String = "=") As List(Of Int32)
     Set(ByVal value As List(Of Int32))
-      SetFilter(TABLE_NAME, "LocationRowId", DbType.Int32, value, arithOperator, alias1:="LocationRowIds", alias2:="LocationRowIds")
+      SetFilter(TABLE_NAME, "LocationRowId", DbType.Int32, value, arithOperator, description:="LocationRowIds", parameterName:="LocationRowIds")
     End Set
   End Property
   Public Property LocationRowCode(Optional ByVal arithOperator As String = "=") As String
@@ -138,7 +138,7 @@ Partial Public Class vw_PalletReportServerMode
   End Property
   Public WriteOnly Property PackProductIds(Optional ByVal arithOperator As String = "=") As List(Of Int32)
     Set(ByVal value As List(Of Int32))
-      SetFilter(TABLE_NAME, "PackProductId", DbType.Int32, value, arithOperator, alias1:="PackProductIds", alias2:="PackProductIds")
+      SetFilter(TABLE_NAME, "PackProductId", DbType.Int32, value, arithOperator, description:="PackProductIds", parameterName:="PackProductIds")
     End Set
   End Property
   Public Property PackProductCode(Optional ByVal arithOperator As String = "=") As String
@@ -179,7 +179,7 @@ Partial Public Class vw_PalletReportServerMode
   End Property
   Public WriteOnly Property PackVarietyIds(Optional ByVal arithOperator As String = "=") As List(Of Int32)
     Set(ByVal value As List(Of Int32))
-      SetFilter(TABLE_NAME, "PackVarietyId", DbType.Int32, value, arithOperator, alias1:="PackVarietyIds", alias2:="PackVarietyIds")
+      SetFilter(TABLE_NAME, "PackVarietyId", DbType.Int32, value, arithOperator, description:="PackVarietyIds", parameterName:="PackVarietyIds")
     End Set
   End Property
   Public Property PackVarietyCode(Optional ByVal arithOperator As String = "=") As String
@@ -208,7 +208,7 @@ Partial Public Class vw_PalletReportServerMode
   End Property
   Public WriteOnly Property PackGradeIds(Optional ByVal arithOperator As String = "=") As List(Of Int32)
     Set(ByVal value As List(Of Int32))
-      SetFilter(TABLE_NAME, "PackGradeId", DbType.Int32, value, arithOperator, alias1:="PackGradeIds", alias2:="PackGradeIds")
+      SetFilter(TABLE_NAME, "PackGradeId", DbType.Int32, value, arithOperator, description:="PackGradeIds", parameterName:="PackGradeIds")
     End Set
   End Property
   Public Property PackGradeCode(Optional ByVal arithOperator As String = "=") As String
@@ -237,7 +237,7 @@ Partial Public Class vw_PalletReportServerMode
   End Property
   Public WriteOnly Property PackProduceIds(Optional ByVal arithOperator As String = "=") As List(Of Int32)
     Set(ByVal value As List(Of Int32))
-      SetFilter(TABLE_NAME, "PackProduceId", DbType.Int32, value, arithOperator, alias1:="PackProduceIds", alias2:="PackProduceIds")
+      SetFilter(TABLE_NAME, "PackProduceId", DbType.Int32, value, arithOperator, description:="PackProduceIds", parameterName:="PackProduceIds")
     End Set
   End Property
   Public Property PackProduceCode(Optional ByVal arithOperator As String = "=") As String
@@ -266,7 +266,7 @@ Partial Public Class vw_PalletReportServerMode
   End Property
   Public WriteOnly Property PackHandlingUnitIds(Optional ByVal arithOperator As String = "=") As List(Of Int32)
     Set(ByVal value As List(Of Int32))
-      SetFilter(TABLE_NAME, "PackHandlingUnitId", DbType.Int32, value, arithOperator, alias1:="PackHandlingUnitIds", alias2:="PackHandlingUnitIds")
+      SetFilter(TABLE_NAME, "PackHandlingUnitId", DbType.Int32, value, arithOperator, description:="PackHandlingUnitIds", parameterName:="PackHandlingUnitIds")
     End Set
   End Property
   Public Property PackHandlingUnitCode(Optional ByVal arithOperator As String = "=") As String
@@ -315,7 +315,7 @@ Partial Public Class vw_PalletReportServerMode
   End Property
   Public WriteOnly Property PackProductSizeIds(Optional ByVal arithOperator As String = "=") As List(Of Int32)
     Set(ByVal value As List(Of Int32))
-      SetFilter(TABLE_NAME, "PackProductSizeId", DbType.Int32, value, arithOperator, alias1:="PackProductSizeIds", alias2:="PackProductSizeIds")
+      SetFilter(TABLE_NAME, "PackProductSizeId", DbType.Int32, value, arithOperator, description:="PackProductSizeIds", parameterName:="PackProductSizeIds")
     End Set
   End Property
   Public Property PackProductSizeCode(Optional ByVal arithOperator As String = "=") As String
@@ -344,7 +344,7 @@ Partial Public Class vw_PalletReportServerMode
   End Property
   Public WriteOnly Property PackProductColourIds(Optional ByVal arithOperator As String = "=") As List(Of Int32)
     Set(ByVal value As List(Of Int32))
-      SetFilter(TABLE_NAME, "PackProductColourId", DbType.Int32, value, arithOperator, alias1:="PackProductColourIds", alias2:="PackProductColourIds")
+      SetFilter(TABLE_NAME, "PackProductColourId", DbType.Int32, value, arithOperator, description:="PackProductColourIds", parameterName:="PackProductColourIds")
     End Set
   End Property
   Public Property PackProductColourCode(Optional ByVal arithOperator As String = "=") As String
@@ -373,7 +373,7 @@ Partial Public Class vw_PalletReportServerMode
   End Property
   Public WriteOnly Property PackBrandIds(Optional ByVal arithOperator As String = "=") As List(Of Int32)
     Set(ByVal value As List(Of Int32))
-      SetFilter(TABLE_NAME, "PackBrandId", DbType.Int32, value, arithOperator, alias1:="PackBrandIds", alias2:="PackBrandIds")
+      SetFilter(TABLE_NAME, "PackBrandId", DbType.Int32, value, arithOperator, description:="PackBrandIds", parameterName:="PackBrandIds")
     End Set
   End Property
   Public Property PackBrandCode(Optional ByVal arithOperator As String = "=") As String
@@ -402,7 +402,7 @@ Partial Public Class vw_PalletReportServerMode
   End Property
   Public WriteOnly Property PackCountryOfOriginIds(Optional ByVal arithOperator As String = "=") As List(Of Int32)
     Set(ByVal value As List(Of Int32))
-      SetFilter(TABLE_NAME, "PackCountryOfOriginId", DbType.Int32, value, arithOperator, alias1:="PackCountryOfOriginIds", alias2:="PackCountryOfOriginIds")
+      SetFilter(TABLE_NAME, "PackCountryOfOriginId", DbType.Int32, value, arithOperator, description:="PackCountryOfOriginIds", parameterName:="PackCountryOfOriginIds")
     End Set
   End Property
   Public Property PackCountryOfOriginCode(Optional ByVal arithOperator As String = "=") As String
@@ -431,7 +431,7 @@ Partial Public Class vw_PalletReportServerMode
   End Property
   Public WriteOnly Property PackProductGroupIds(Optional ByVal arithOperator As String = "=") As List(Of Int32)
     Set(ByVal value As List(Of Int32))
-      SetFilter(TABLE_NAME, "PackProductGroupId", DbType.Int32, value, arithOperator, alias1:="PackProductGroupIds", alias2:="PackProductGroupIds")
+      SetFilter(TABLE_NAME, "PackProductGroupId", DbType.Int32, value, arithOperator, description:="PackProductGroupIds", parameterName:="PackProductGroupIds")
     End Set
   End Property
   Public Property PackProductGroupCode(Optional ByVal arithOperator As String = "=") As String

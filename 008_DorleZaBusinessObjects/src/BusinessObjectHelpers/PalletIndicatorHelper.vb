@@ -139,7 +139,7 @@ Public Class PalletIndicatorHelper
 
         Dim palletIndicatorTypeFargs As New PalletIndicatorType.FilterArguments
         If excludeNA Then
-            palletIndicatorTypeFargs(">") = 0
+            palletIndicatorTypeFargs.Id(">") = 0
         End If
 
         If Me.Options.OnlyIncludeReceiptIndicatorTypes Then

@@ -9,7 +9,7 @@ Public Module FilterParameterExtensions
 
     Dim ret As New List(Of IFilterParameter)
 
-    For Each filter In filterParameters
+    For Each filter As IFilterParameter In filterParameters
 
       ' Each filter becomes a new object, so changing a copy leaves the source list's filters
       ' untouched; FieldValue is assigned, not cloned.
@@ -40,7 +40,7 @@ Public Module FilterParameterExtensions
 
     Dim ret = String.Empty
 
-    For Each filter In filterParameters
+    For Each filter As IFilterParameter In filterParameters
       ' The separator goes only between entries, so one "FieldName Operator Value" part appears
       ' per filter and an empty list gives an empty string.
       If ret.Length > 0 Then

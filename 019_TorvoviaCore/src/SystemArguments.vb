@@ -185,7 +185,7 @@ Public Class SystemArguments
     Public Sub ShowErr(ByVal sender As Object, ByVal ex As Exception) Implements IRenreLorError.ShowErr, ISystemArguments.ShowErr
         ' Goes through the four-argument overload with SendToLog False, so this form never
         ' asks Err to log.
-        ShowErr(sender, Nothing, ex, False)
+        ShowErr(sender, "", ex, False)
     End Sub
     ''' <summary>
     ''' Standard ShowErr method - ie each of the Show-Err(..) methods MUST call other versions of ShowErr unless at the bottom (ie the most fundamental) this ensures that the 'Err' object is only called here in the core.

@@ -116,7 +116,7 @@ Partial Public Class MasterDetailOrderedPalletDataProvider
 		' numeric throws.
 		Dim orderID = args.FilterParameters.Where(Function(fp) fp.FieldName = "OrderID").Select(Function(fp) CInt(fp.FieldValue)).FirstOrDefault
 		Dim filter = New vw_OrderedPalletDetails.FilterArguments
-		filter.Id("=") = orderID
+		filter.OrderId("=") = orderID
 		Dim dt As DataTable = New vw_OrderedPalletDetails(_sysArgs, Nothing).ListAsDataTable(args)
 
 		' Rows are grouped on Pallet, and master and detail are related on that same column.

@@ -428,7 +428,7 @@ WHERE (Despatch.DespatchID = @DespatchId)"
     Dim results As DataTable = Nothing
     Dim fargs As IFilterArguments
     fargs = New Despatch.FilterArguments
-    CType(fargs, Despatch.FilterArguments)("=") = despatchIds.ToList()
+    CType(fargs, Despatch.FilterArguments).Ids("=") = despatchIds.ToList()
     Dim whereString As String = Data.CreateWhereFromArrayList(fargs)
 
     Try
@@ -480,7 +480,7 @@ WHERE (Despatch.DespatchID = @DespatchId)"
     Dim results As DataTable = Nothing
     Dim fargs As IFilterArguments
     fargs = New Despatch.FilterArguments
-    CType(fargs, Despatch.FilterArguments)("=") = despatchIds.ToList()
+    CType(fargs, Despatch.FilterArguments).Ids("=") = despatchIds.ToList()
     Dim whereString As String = Data.CreateWhereFromArrayList(fargs)
 
     Try

@@ -502,7 +502,7 @@ Partial Public Class Despatch
   Private Sub GetPalletDetails(ByRef pallets As DataTable)
 
     Dim args As New vw_DespatchPackPalletSummary.FilterArguments
-    args.Id("=") = CInt(ID)
+    args.DespatchId("=") = CInt(ID)
     Dim Pl As New vw_DespatchPackPalletSummary(mSysArgs, Nothing)
     Dim oTable As New DataTable
     Dim palletPacksAllProductUnit As New DataTable

@@ -187,7 +187,7 @@ Public Class WebPortalControlLoads
             filterObject.DeletedDate(">") = Now
             filterObject.Id(">") = 0
         Else
-            filterObject("=") = userIds
+            filterObject.MarketerIds("=") = userIds
         End If
         Return (New Marketer(sysArgs)).FetchListForComboControl(filterObject)
     End Function

@@ -55,7 +55,7 @@ Public Class InventoryHelper
 
 				Dim pFilt As New Pack.FilterArguments
 				pFilt.Clear()
-				pFilt("=") = batch.ToList
+				pFilt.Ids("=") = batch.ToList
 				Dim pacDt As DataTable = New Pack(sysArgs, dbTrans).FetchListWithProperties(pFilt, packsFields)
 
 				' Packs with no pallet (PalletID of zero or less) add nothing here. Pallet ids

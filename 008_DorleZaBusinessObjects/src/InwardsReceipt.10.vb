@@ -84,11 +84,11 @@ Partial Public Class InwardsReceipt
             Dim result As IMethodResult = mPlanting.OpenRecord(plantingId)
             Dim actualUnitsPerPallet As Decimal = 1
             Dim applicableProductToPalletType As ProductToPalletType
-            If result.Result <> Constants.SUCCESS Then
+            If result.Result <> MethodResultStatus.Success Then
                 Throw New Exception(String.Format("Cannot open planting record, {0}", result.ErrorMessage))
             End If
             result = product.OpenRecord(productId)
-            If result.Result <> Constants.SUCCESS Then
+            If result.Result <> MethodResultStatus.Success Then
                 Throw New Exception(String.Format("Cannot open product record, {0}", result.ErrorMessage))
             End If
             unitWeight = product.Weight
@@ -116,7 +116,7 @@ Partial Public Class InwardsReceipt
                 Dim myReceiptPack As New InwardsReceiptPack(sysArgs)
                 Dim myPkArgs As New InwardsReceiptPack.FilterArguments
                 myPkArgs.InwardsReceiptId = rcpt.ID
-                If myReceiptPack.OpenRecordByFilterArguments(myPkArgs).Result = Constants.SUCCESS Then
+                If myReceiptPack.OpenRecordByFilterArguments(myPkArgs).Result = MethodResultStatus.Success Then
                     If myReceiptPack.Pack.PlantingId = plantingId Then
                         receiptFound = True
                         receipt = rcpt
@@ -155,7 +155,7 @@ Partial Public Class InwardsReceipt
                     .TransportCompanyId = -1
                     .PickGangId = -1
                     result = .SaveRecord()
-                    If result.Result <> Constants.SUCCESS Then
+                    If result.Result <> MethodResultStatus.Success Then
                         Throw New Exception(String.Format("Cannot create new receipt record, {0}", result.ErrorMessage))
                     End If
                 End With
@@ -164,7 +164,7 @@ Partial Public Class InwardsReceipt
             ' It takes the receipt's own date, which for a reused receipt can differ from
             ' harvestDate.
             result = Batch.CreateBatch(sysArgs, plantingId, receipt.ReceiptedDate, receipt.DestinationFacility.PackerId, batchId)
-            If result.Result <> Constants.SUCCESS Then
+            If result.Result <> MethodResultStatus.Success Then
                 Throw New Exception(String.Format("Cannot create new batch record, {0}", result.ErrorMessage))
             End If
             Return ProcessQuickReceiptBins(sysArgs, receipt.ID, receipt.ReceiptedDate, plantingId, batchId, productId, facilityId, binTypeId, binQuantity, actualUnitsPerPallet, unitWeight, binIds)
@@ -234,7 +234,7 @@ Partial Public Class InwardsReceipt
                 dbTransaction.Commit()
             End Using
             sysArgs.ObjectEvents.CacheObjectTypeCommit()
-            result = New MethodResult(Constants.SUCCESS)
+            result = New MethodResult(MethodResultStatus.Success)
         Catch ex As Exception
             sysArgs.ObjectEvents.CacheDrop()
             result = New MethodResult(Constants.Errored, String.Format("Could not create bins, {0}", ex.Message))

@@ -192,7 +192,7 @@ Partial Public Class InwardsReceipt
         ' in the same way.
         If originalsOnly Then
             Dim filterArgs As New vw_ReceiptPalletSummaryOriginals.FilterArguments
-            filterArgs.Id("=") = receiptId
+            filterArgs.InwardsReceiptId("=") = receiptId
 
             ' Nothing is passed for the transaction, so this read does not use mDbTransaction.
             Dim palletSummaryData = New vw_ReceiptPalletSummaryOriginals(mSysArgs, Nothing)
@@ -200,7 +200,7 @@ Partial Public Class InwardsReceipt
             result = palletSummaryData.ListAsDataTable(filterArgs)
         Else
             Dim filterArgs As New vw_ReceiptPalletSummary.FilterArguments
-            filterArgs.Id("=") = receiptId
+            filterArgs.InwardsReceiptId("=") = receiptId
 
             Dim palletSummaryData = New vw_ReceiptPalletSummary(mSysArgs, Nothing)
 
@@ -221,7 +221,7 @@ Partial Public Class InwardsReceipt
 
         If originalsOnly Then
             Dim filterArgs As New vw_ReceiptPalletSummaryOriginals.FilterArguments
-            filterArgs.Id("=") = receiptId
+            filterArgs.InwardsReceiptId("=") = receiptId
 
             ' Nothing is passed for the transaction, so this read does not use mDbTransaction.
             Dim plantingSummaryData = New vw_ReceiptPalletSummaryOriginals(mSysArgs, Nothing)
@@ -229,7 +229,7 @@ Partial Public Class InwardsReceipt
             result = plantingSummaryData.ListAsPlantingSummary(filterArgs)
         Else
             Dim filterArgs As New vw_ReceiptPalletSummary.FilterArguments
-            filterArgs.Id("=") = receiptId
+            filterArgs.InwardsReceiptId("=") = receiptId
 
             Dim plantingSummaryData = New vw_ReceiptPalletSummary(mSysArgs, Nothing)
 

@@ -70,7 +70,7 @@ Facility ON InwardsReceipt.DestinationFacilityId = Facility.FacilityId"
   Public Function PopulateExternalLoadNumber(receiptId As Integer, Optional trans As DbTransaction = Nothing) As String
     Try
       Dim args As New vw_InwardsReceiptExternalLoadNumber.FilterArguments
-      args.Id("=") = receiptId
+      args.InwardsReceiptId("=") = receiptId
       Dim extLoadNums As DataTable = New vw_InwardsReceiptExternalLoadNumber(mSysArgs, trans).ListAsDataTable(args)
       Dim extLoadNum As String = String.Empty
       ' No row for the receipt leaves the result as String.Empty.

@@ -1237,7 +1237,7 @@ Public Class Market
 
 	Public Function LoadAvailableMarketsForPallet(ByVal palletId As Integer) As DataTable
 		Dim filterArgs As New vw_PalletAvailableMarkets.FilterArguments
-		filterArgs.Id("=") = palletId
+		filterArgs.PalletId("=") = palletId
 		Dim obj As New vw_PalletAvailableMarkets(mSysArgs, Nothing) 
 		Return obj.ListAsDataTable(filterArgs)
 	End Function

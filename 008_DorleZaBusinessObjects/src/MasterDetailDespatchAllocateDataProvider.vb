@@ -121,7 +121,7 @@ Public Class MasterDetailDespatchAllocateDataProvider
         Dim despId As Integer = args.FilterParameters.Where(Function(fp) fp.FieldName = "DespatchID").Select(Function(fp) CInt(fp.FieldValue)).FirstOrDefault
 
         Dim filterArgs As New vw_DespatchAllocatePackPalletSummary.FilterArguments
-        filterArgs.Id("=") = despId
+        filterArgs.DespatchId("=") = despId
 
         Dim dt As DataTable = New vw_DespatchAllocatePackPalletSummary(_sysArgs, Nothing).ListAsDataTable(args)
         Return GetDataSetFromDataTable(dt, {"Pallet"}, "Pallet", "Pallet")

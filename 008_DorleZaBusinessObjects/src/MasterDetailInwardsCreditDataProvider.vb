@@ -94,7 +94,7 @@ Public Class MasterDetailInwardsCreditDataProvider
         Dim inwardsReceiptId As Integer = args.FilterParameters.Where(Function(fp) fp.FieldName = "InwardsReceiptId").Select(Function(fp) CInt(fp.FieldValue)).FirstOrDefault
 
         Dim filterArgs As New vw_InwardsPalletListForReturn.FilterArguments
-        filterArgs.Id("=") = inwardsReceiptId
+        filterArgs.InwardsReceiptId("=") = inwardsReceiptId
 
         Dim dt As DataTable = New vw_InwardsPalletListForReturn(_sysArgs, Nothing).ListAsDataTable(args)
         ' Master rows are grouped by PalletNumber and linked to detail rows on the same field,

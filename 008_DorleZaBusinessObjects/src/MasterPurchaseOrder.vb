@@ -3307,7 +3307,7 @@ Public Class MasterPurchaseOrder
     '*****************************************************************************
     Public Function GetAvailableProductQuantity(ByVal productId As Integer, ByVal palletTypeId As Integer) As Decimal
         Dim filterArgs As New vw_MasterPurchaseOrderReceipted.FilterArguments
-        filterArgs.Id = CInt(ID)
+        filterArgs.MasterPurchaseOrderId = CInt(ID)
         filterArgs.PalletTypeId = palletTypeId
         filterArgs.ProductId = productId
 

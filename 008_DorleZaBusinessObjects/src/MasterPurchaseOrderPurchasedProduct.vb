@@ -1047,7 +1047,7 @@ myDb.AddInParameter(myDbCommand, DISPLAY_FIELDNAME, DbType.Int32, MasterPurchase
         If Not IsNew Then
 
             Dim receiptArgs As New vw_MasterPurchaseOrderReceipted.FilterArguments
-            receiptArgs.Id("=") = MasterPurchaseOrderId
+            receiptArgs.MasterPurchaseOrderId("=") = MasterPurchaseOrderId
             receiptArgs.PalletTypeId() = PalletTypeId
             receiptArgs.ProductId() = ProductId
 
@@ -1185,7 +1185,7 @@ Select Case mSysArgs.ClientType
 	' in DeleteRecord.
 	EnforceDelete = True
 	Dim receiptArgs As New vw_MasterPurchaseOrderReceipted.FilterArguments
-	receiptArgs.Id("=") = MasterPurchaseOrderId
+	receiptArgs.MasterPurchaseOrderId("=") = MasterPurchaseOrderId
                 receiptArgs.PalletTypeId() = PalletTypeId
                 receiptArgs.ProductId() = ProductId
 

@@ -172,19 +172,19 @@ Public Class OperationalCostCharacteristic
         Get
 
             Select Case CharacteristicParentId
-                Case CharacteristicParent.Constants.Credit
+                Case CharacteristicParent.CharacteristicParentIndex.Credit
                     Return "Credit"
-                Case CharacteristicParent.Constants.Despatch
+                Case CharacteristicParent.CharacteristicParentIndex.Despatch
                     Return "Despatch"
-                Case CharacteristicParent.Constants.PackRun
+                Case CharacteristicParent.CharacteristicParentIndex.PackRun
                     Return "Packrun"
-                Case CharacteristicParent.Constants.PurchaseOrder
+                Case CharacteristicParent.CharacteristicParentIndex.PurchaseOrder
                     Return "Purchase Order"
-                Case CharacteristicParent.Constants.SellLine
+                Case CharacteristicParent.CharacteristicParentIndex.SellLine
                     Return "Master Purchase Order"
-                Case CharacteristicParent.Constants.Template
+                Case CharacteristicParent.CharacteristicParentIndex.Template
                     Return "Template"
-                Case CharacteristicParent.Constants.PaymentPool
+                Case CharacteristicParent.CharacteristicParentIndex.PaymentPool
                     Return "Payment Pool"
                 Case Else
                     Return "Operational Cost"

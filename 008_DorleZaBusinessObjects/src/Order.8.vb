@@ -283,7 +283,7 @@ Partial Public Class Order
         Try
             Dim tps As New vw_PackrunTippedPallets(mSysArgs, myTran)
             Dim fltr As New vw_PackrunTippedPallets.FilterArguments
-            fltr.Id("=") = CInt(myPackrun.ID)
+            fltr.PackrunId("=") = CInt(myPackrun.ID)
             Dim tippedPalletsDatatable = tps.ListAsDataTable(fltr)
 
             ' Return orders cannot be priced without tipped pallets.

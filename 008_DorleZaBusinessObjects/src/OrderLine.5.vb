@@ -102,7 +102,7 @@ Partial Public Class OrderLine
     If orderLineIds.Count = 0 Then Return New Dictionary(Of Integer, Integer)
 
     Dim pArgs = New OrderLine.FilterArguments()
-    pArgs("=") = orderLineIds
+    pArgs.Ids("=") = orderLineIds
 
     ' Rows are grouped by line and by CountUnitsAtPalletLevel. Pallet-level handling units count
     ' distinct pallets and all others count packs. One line can return two rows when its packs
@@ -138,7 +138,7 @@ Partial Public Class OrderLine
     If orderLineIds.Count = 0 Then Return New Dictionary(Of Integer, Integer)
 
     Dim pArgs = New OrderLine.FilterArguments()
-    pArgs("=") = orderLineIds
+    pArgs.Ids("=") = orderLineIds
 
     ' Same counting rule as GetDispatchedPackCount, but over DespatchAllocatePack.
     Dim sSQL As String = "SELECT OrderLine.OrderLineId, CASE WHEN CountUnitsAtPalletLevel = 1 THEN COUNT(DISTINCT PalletID) ELSE COUNT(DespatchAllocatePackId) END AS PackCount" &

@@ -293,7 +293,7 @@ Partial Public Class Packrun
         Dim dt As New DataTable
 
         Dim args As New vw_RunPackoutTipped.FilterArguments()
-        args.Id("=") = packrunId
+        args.PackrunId("=") = packrunId
 
         dt = New vw_RunPackoutTipped(mSysArgs).ListAsDataTable(args)
 

@@ -246,7 +246,7 @@ Partial Public Class Packrun
     Public Function ListAsDatatableBySupplierId(value As Integer, deletedDate As DateTime, completedOnly As Boolean, Optional startDate As DateTime = Nothing, Optional endDate As DateTime = Nothing) As DataTable
         Dim result As DataTable
         Dim filterArgs As New vw_PackrunsBySupplier.FilterArguments
-        filterArgs.Id("=") = value
+        filterArgs.SupplierId("=") = value
         If startDate <> DateTime.MinValue And endDate <> DateTime.MinValue Then
             filterArgs.StartDateTimeRangeSet(startDate, endDate)
             If completedOnly Then
@@ -279,7 +279,7 @@ Partial Public Class Packrun
     Public Function PackoutDataAsDatatable(value As Integer) As DataTable
         Dim result As DataTable
         Dim filterArgs As New vw_PackrunPackedProduct.FilterArguments
-        filterArgs.Id("=") = value
+        filterArgs.PackrunId("=") = value
         Dim sqlSelect, sqlOrderBy, sqlGroupBy, sqlWhere As String
         Select Case filterArgs.OptionalStringArgument
             Case ""

@@ -575,7 +575,7 @@ Partial Public Class Packrun
 		End If
 		'Returns true if market not held on packrun
 		Dim args As New vw_PackrunExcludedMarkets.FilterArguments
-		args.Id("=") = packrunId
+		args.PackrunId("=") = packrunId
 		Dim tblMarketHolds As DataTable = New vw_PackrunExcludedMarkets(mSysArgs, mDbTransaction).ListAsDataTable(args)
 		For Each dr As DataRow In tblMarketHolds.Rows
 			If dr.NzInt("MarketId") = marketId Then Return False

@@ -211,7 +211,7 @@ Public Class PackrunInvoiceCreator
                 args.StartDateTimeRangeSet(_packrunInvoicePeriod.StartDate, _packrunInvoicePeriod.EndDate)
             Case CalculationMethod.Packrun
                 ' Packrun mode filters on the packrun id alone, with no date range.
-                args.Id("=") = _packrunId
+                args.PackrunId("=") = _packrunId
             Case Else
                 ' Reached only if a new CalculationMethod member is added without a case here.
                 Throw New Exception("Calculation method not supported.")

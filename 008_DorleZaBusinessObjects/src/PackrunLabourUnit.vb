@@ -1394,7 +1394,7 @@ Public Class PackrunLabourUnit
                 ' Instantiate the required Filter Arguments to specify Packrun downtime entries.
                 Dim args As New vw_PackrunDowntimeReasons.FilterArguments
                 ' The downtime view is filtered on its Id with the packrun id.
-                args.Id("=") = CType(filterArgs, PackrunLabourUnit.FilterArguments).PackrunId("=")
+                args.PackrunId("=") = CType(filterArgs, PackrunLabourUnit.FilterArguments).PackrunId("=")
                 ' Only downtime entries created at or before the packrun record's CreatedDateTime
                 ' are counted.
                 args.CreatedDateTime("<=") = objPackrun.CreatedDateTime

@@ -62,7 +62,7 @@ Partial Public Class Pallet
             Dim dfa As New DebitPallet.FilterArguments
             ' The debit check filters on the pallet ids alone, so a debit on any of these
             ' pallets blocks the undespatch, whatever despatch it came from.
-            dfa("=") = idList.ToList()
+            dfa.PalletIds("=") = idList.ToList()
             If theDebitPallet.RecordExists(dfa) Then
                 Throw New Exception("Unable to Undespatch pallet(s), one or more pallets selected are debited.")
             End If

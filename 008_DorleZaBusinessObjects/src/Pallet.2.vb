@@ -694,7 +694,7 @@ Partial Public Class Pallet
     ''' </summary>
     Public Function ListAsPalletsByPalletIDs(IDs As List(Of Int32)) As List(Of Pallet)
         Dim args As New FilterArguments
-        args("=") = IDs
+        args.PalletIDs("=") = IDs
         Return ListAsPallets(args)
     End Function
 

@@ -296,7 +296,7 @@ Partial Public Class Pallet
 
             'Setup the filters to find grower returns by dispatched order line Id.
             Dim args As New GrowerReturn.FilterArguments
-            args("=") = dispatchedOrderLineIds.ToList
+            args.OrderLineIds("=") = dispatchedOrderLineIds.ToList
 
             'Get grower returns matching the dispatched data.
             Dim growerReturnCount As Integer = growerReturn.RecordCount(args)

@@ -524,7 +524,7 @@ WHERE (Pallet.PalletId IN ({0}))", String.Join(",", palletIds))
 
     Public Function IsOnHold(palletIDs As List(Of Int32), Optional holdType As PalletIndicatorType.HoldTypes = PalletIndicatorType.HoldTypes.Undefined) As Boolean
         Dim filterArgs As New FilterArguments
-        filterArgs("=") = palletIDs
+        filterArgs.PalletIDs("=") = palletIDs
         Return PalletOnHold(filterArgs, holdType)
     End Function
 

@@ -1598,7 +1598,7 @@ Imports System.Text
         Dim filterargs As New vw_PalletIndicators.FilterArguments
         ' This assigns through the default member of vw_PalletIndicators.FilterArguments with
         ' an "=" operator.
-        filterargs.Id("=") = palId
+        filterargs.PalletId("=") = palId
         Return New vw_PalletIndicators(mSysArgs, Nothing).ListAsDataTable(filterargs)
     End Function
 
@@ -1617,7 +1617,7 @@ Imports System.Text
 ", dbo.vw_PalletIndicators.PalletIndicatorTypeDescription" &
 " FROM dbo.vw_PalletIndicators"
         Dim filterArgs As New vw_PalletIndicators.FilterArguments
-        filterArgs.Id("=") = palId
+        filterArgs.PalletId("=") = palId
         whereSQL = Torvovia.Core.Data.CreateWhereFromArrayList(filterArgs)
         ' Rows are ordered by indicator type code, so the enquiry shows one line per type in a
         ' fixed order.

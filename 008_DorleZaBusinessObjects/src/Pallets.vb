@@ -539,7 +539,7 @@ Partial Public Class Pallet : Inherits BaseBusinessClass : Implements IBulkTrans
 			FROM Pack
 		"
 		Dim myCrit As New Pack.FilterArguments
-		myCrit("=") = packIds
+		myCrit.Ids("=") = packIds
 		Using myCmd As DbCommand = CreateCommand(SysArgs, mDbTransaction, myCrit, sql, CreateWhereFromArrayList(myCrit), String.Empty, "")
 			Return ExecuteDataTable(SysArgs, mDbTransaction, myCmd).AsEnumerable().Select(Function(dr) dr.NzInt("PalletID")).ToList()
 		End Using

@@ -238,7 +238,7 @@ Public Class PreprintedBinReceiptDataProcessor
         Dim syncDataSet As DataSet = DeserializeDataSet(syncData)
 
         Dim filter As New OfflineReceiptSyncError.FilterArguments()
-        filter("=") = syncErrorIds
+        filter.SyncErrorIds("=") = syncErrorIds
 
         Dim syncErrObj As New OfflineReceiptSyncError(sysArgs)
         binsDt = syncErrObj.FetchDataForProcessing(filter)

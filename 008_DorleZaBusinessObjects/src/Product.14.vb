@@ -159,7 +159,7 @@ Partial Public Class Product
 
     filterArgs2.DeletedDate(">") = Now
 
-    filterArgs2.Id("<>") = -1
+    filterArgs2.ProductId("<>") = -1
     filterArgs2.PalletStatusId("=") = 1
     filterArgs2.FacilityId("=") = facilityId
 
@@ -295,7 +295,7 @@ Partial Public Class Product
 
     filterArgs.DeletedDate(">") = Now
 
-    filterArgs.Id("<>") = -1
+    filterArgs.ProductId("<>") = -1
     filterArgs.PalletStatusId("=") = 1
     filterArgs.FacilityId("=") = facilityId
 

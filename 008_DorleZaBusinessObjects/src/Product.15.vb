@@ -583,7 +583,7 @@ Partial Public Class Product
     Public Function ListAsDataTableBySupplier(supplierId As Integer) As DataTable
         Dim x As New vw_SupplierProducts(mSysArgs, Nothing)
         Dim filter As New vw_SupplierProducts.FilterArguments
-        filter.Id("=") = supplierId
+        filter.SupplierId("=") = supplierId
         Return x.ListAsDataTable(filter)
     End Function
 

@@ -231,7 +231,7 @@ Partial Public Class Product
                     Dim filterArgs = New HandlingUnitType.FilterArguments
                     ' Matches on the handling unit type code rather than on a key, through the
                     ' HandlingUnitTypeCode property.
-                    filterArgs("=") = handlingUnitTypeCode
+                    filterArgs.HandlingUnitTypeCode("=") = handlingUnitTypeCode
                     .OpenRecordWithProperties(filterArgs, New String() {"HandlingUnitTypeCode"})
                 End With
             End If

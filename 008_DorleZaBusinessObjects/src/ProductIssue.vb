@@ -1239,14 +1239,14 @@ Public Class ProductIssue
         If HasChanges Then
             'check if record has children
             Dim filterArgs As New vw_ProductIssueRecalls.FilterArguments
-            filterArgs.Id("=") = ID
+            filterArgs.ProductIssueId("=") = ID
             ' These lookups are built with no transaction, unlike the rest of the save. Any
             ' row in either view blocks a change to this issue, whatever field was changed.
             Dim datTable As DataTable = New vw_ProductIssueRecalls(mSysArgs, Nothing).ListAsDataTable(filterArgs)
             ' For a new record ID is 0, so these views are queried with id 0.
             If datTable.Rows.Count > 0 Then validateRecordResults.Add(New ValidateRecordResult("ProductIssueId", "Cannot change a Product Issue that has Product Recalls against it."))
             Dim filterArgs1 As New vw_ProductIssuePallets.FilterArguments
-            filterArgs1.Id("=") = ID
+            filterArgs1.ProductIssueId("=") = ID
             Dim datTable1 As DataTable = New vw_ProductIssuePallets(mSysArgs, Nothing).ListAsDataTable(filterArgs1)
             If datTable1.Rows.Count > 0 Then validateRecordResults.Add(New ValidateRecordResult("ProductIssueId", "Cannot change a Product Issue that has Pallets against it."))
         End If

@@ -18,7 +18,7 @@ Public Class ProductIssueHelper
         'loop the pallet data and add up all the weight for each product
         Dim pallets As New vw_ProductIssuePallets(mSysArgs, mDbTransaction)
         Dim packsArguments As New vw_ProductIssuePallets.FilterArguments()
-        packsArguments.Id("=") = productIssueId
+        packsArguments.ProductIssueId("=") = productIssueId
         Dim packsTable As DataTable = pallets.ListAsDataTable(packsArguments)
 
         'recreate productIssue lines
@@ -47,7 +47,7 @@ Public Class ProductIssueHelper
             'add the estimated quantity for the issue line
             Dim seedYieldFilter As New vw_SeedYieldForProductIssueLine.FilterArguments()
             seedYieldFilter.ProductIssueId("=") = pi_line.ProductIssueId
-            seedYieldFilter("=") = pi_line.ProductId
+            seedYieldFilter.ProductId("=") = pi_line.ProductId
             Dim seedYieldData = New vw_SeedYieldForProductIssueLine(mSysArgs, mDbTransaction).ListAsDataTable(seedYieldFilter)
             If seedYieldData.Rows.Count > 0 Then
                 ' Only the first yield row is used. By weight, the estimate is summed pack weight

@@ -2813,7 +2813,7 @@ Public Class ServiceInvoice
 					Next
 
 					Dim despatchFilterArgs As New vw_DispatchesBySupplier.FilterArguments
-					despatchFilterArgs.Id("=") = CInt(supplierItem.ID)
+					despatchFilterArgs.SupplierId("=") = CInt(supplierItem.ID)
 					despatchFilterArgs.DespatchDateRangeSet(invoiceDate.StartOfDay(), invoiceDate.EndOfDay())
 					Dim dtDespatch As DataTable = New vw_DispatchesBySupplier(sysArgs, transaction).ListAsDataTable(despatchFilterArgs)
 

@@ -2211,7 +2211,7 @@ Imports System.Data.SqlClient
         Dim searchArgs As New vw_DespatchPackWeightsBySupplier.FilterArguments
         Dim supplierWeight As Decimal
         Dim dtWeights As DataTable
-        searchArgs("=") = CType(refDespatch.ID(), Integer)
+        searchArgs.DespatchId("=") = CType(refDespatch.ID(), Integer)
         Dim manager As New vw_DespatchPackWeightsBySupplier(sysArgs, tran)
         dtWeights = manager.ListAsDataTable(searchArgs)
         totalWeight = (From x In dtWeights Select CDec(x("Weight"))).Sum

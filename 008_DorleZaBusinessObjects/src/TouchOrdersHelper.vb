@@ -97,7 +97,7 @@ Public Class TouchOrdersHelper
         Dim dt As New DataTable
         Dim filteredDt As DataTable
 
-        selArgs.Id("=") = orderId
+        selArgs.OrderId("=") = orderId
 
         dt = orderDetail.ListAsDataTable(selArgs)
 

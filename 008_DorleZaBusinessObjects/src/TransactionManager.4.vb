@@ -487,7 +487,7 @@ Partial Public Class TransactionManager
         Dim originalOrderline As New OrderLine(mSysArgs, mDbTransaction)
         Dim despatchFilters As New vw_DespatchSubProductQuantities.FilterArguments
         despatchFilters.ParentProductId("=") = dPack.ProductId
-        despatchFilters("=") = dPack.DespatchId
+        despatchFilters.DespatchId("=") = dPack.DespatchId
         Dim vwProd As New vw_DespatchSubProductQuantities(mSysArgs, mDbTransaction)
         Dim originalOrderlineData = vwProd.ListAsDataTable(despatchFilters)
         If originalOrderlineData.Rows.Count > 0 Then
@@ -505,7 +505,7 @@ Partial Public Class TransactionManager
         Dim originalOrderline As New OrderLine(mSysArgs, mDbTransaction)
         Dim despatchFilters As New vw_DespatchSubProductQuantities.FilterArguments
         despatchFilters.ParentProductId("=") = dPack.ProductId
-        despatchFilters("=") = dPack.DespatchId
+        despatchFilters.DespatchId("=") = dPack.DespatchId
         Dim vwProd As New vw_DespatchSubProductQuantities(mSysArgs, mDbTransaction)
         Dim originalOrderlineData = vwProd.ListAsDataTable(despatchFilters)
         Dim mResult As Torvovia.Interfaces.IMethodResult

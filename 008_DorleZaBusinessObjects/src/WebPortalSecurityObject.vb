@@ -131,7 +131,7 @@ Public Class WebPortalSecurityObject
             Dim filteredDataTable As New DataTable
             Dim args = New vw_WebPortalUserObjectIds.FilterArguments
             args.AttributeTypeId("=") = attributeTypeId
-            args.Id("=") = aspUserId
+            args.AspUserId("=") = aspUserId
             args.FunctionalityId("=") = functionalityIndex
             filteredDataTable = (New vw_WebPortalUserObjectIds(_sysArgs, Nothing)).ListAsDataTable(args)
             ' An empty result is thrown into the catch so that no rows and a failed query both

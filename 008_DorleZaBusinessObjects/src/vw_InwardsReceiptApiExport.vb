@@ -239,41 +239,40 @@ Inherits BaseViewObject
     End Class
 
     Public Shared Function GetPropertysFieldName(ByVal m As System.Reflection.MemberInfo) As String
-        ' The cases use NameOf on the model properties, so renaming a model property fails to
-        ' compile here rather than silently dropping the mapping. A new model property cannot be
-        ' used in filter expressions until a case is added.
+        ' The cases name the model's properties. A new model property cannot be used in filter
+        ' expressions until a case is added.
         Select Case m.Name
-            Case NameOf(DorleZa.Models.vw_InwardsReceiptApiExport.ReceiptedDate)
+            Case "ReceiptedDate"
                 Return FieldNames.ReceiptedDate
-            Case NameOf(DorleZa.Models.vw_InwardsReceiptApiExport.Reference)
+            Case "Reference"
                 Return FieldNames.Reference
-            Case NameOf(DorleZa.Models.vw_InwardsReceiptApiExport.DestinationFacilityCode)
+            Case "DestinationFacilityCode"
                 Return FieldNames.DestinationFacilityCode
-            Case NameOf(DorleZa.Models.vw_InwardsReceiptApiExport.Quantity)
+            Case "Quantity"
                 Return FieldNames.Quantity
-            Case NameOf(DorleZa.Models.vw_InwardsReceiptApiExport.PalletTypeCode)
+            Case "PalletTypeCode"
                 Return FieldNames.PalletTypeCode
-            Case NameOf(DorleZa.Models.vw_InwardsReceiptApiExport.VarietyCode)
+            Case "VarietyCode"
                 Return FieldNames.VarietyCode
-            Case NameOf(DorleZa.Models.vw_InwardsReceiptApiExport.BatchCode)
+            Case "BatchCode"
                 Return FieldNames.BatchCode
-            Case NameOf(DorleZa.Models.vw_InwardsReceiptApiExport.MarketerCode)
+            Case "MarketerCode"
                 Return FieldNames.MarketerCode
-            Case NameOf(DorleZa.Models.vw_InwardsReceiptApiExport.SupplierCode)
+            Case "SupplierCode"
                 Return FieldNames.SupplierCode
-            Case NameOf(DorleZa.Models.vw_InwardsReceiptApiExport.PlantingCode)
+            Case "PlantingCode"
                 Return FieldNames.PlantingCode
-            Case NameOf(DorleZa.Models.vw_InwardsReceiptApiExport.SupplierId)
+            Case "SupplierId"
                 Return FieldNames.SupplierId
-            Case NameOf(DorleZa.Models.vw_InwardsReceiptApiExport.InwardsReceiptId)
+            Case "InwardsReceiptId"
                 Return FieldNames.InwardsReceiptId
-            Case NameOf(DorleZa.Models.vw_InwardsReceiptApiExport.VarietyId)
+            Case "VarietyId"
                 Return FieldNames.VarietyId
-            Case NameOf(DorleZa.Models.vw_InwardsReceiptApiExport.GradeId)
+            Case "GradeId"
                 Return FieldNames.GradeId
-            Case NameOf(DorleZa.Models.vw_InwardsReceiptApiExport.MarketerId)
+            Case "MarketerId"
                 Return FieldNames.MarketerId
-            Case NameOf(DorleZa.Models.vw_InwardsReceiptApiExport.IsBinPalletType)
+            Case "IsBinPalletType"
                 Return FieldNames.IsBinPalletType
             Case Else
                 ' Any model property without a case, including ones that exist only on the model,

@@ -396,7 +396,7 @@ Public Class CustomerPricingPeriod
 
         Try
             Dim myDbCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
-            Dim iRowCount As Integer = mSysArgs.ExecuteNonQuery(mDbTransaction, myDbCommand)
+            Dim iRowCount As Integer = Torvovia.Core.Data.ExecuteNonQuery(mSysArgs, mDbTransaction, myDbCommand)
 
             ' No row matched the id and ConcurTimeStamp in the WHERE clause, so the row was
             ' changed or removed since it was read. ReOpenRequired tells the caller the in-memory
@@ -657,7 +657,7 @@ Public Class CustomerPricingPeriod
                 .Id("=") = value
 
                 Using myDbCommand As DbCommand = CreateDeleteDbCommand(filterArgs)
-                    mSysArgs.ExecuteNonQuery(mDbTransaction, myDbCommand)
+                    Torvovia.Core.Data.ExecuteNonQuery(mSysArgs, mDbTransaction, myDbCommand)
                 End Using
                 RecordIsDeleted = True
             End With
@@ -1111,7 +1111,7 @@ Public Class CustomerPricingPeriod
         Dim strSelect As String = "SELECT  CustomerPricingPeriodId, StartDate, EndDate, DeletedDate, CreatedDateTime, ConcurTimeStamp, PricingPeriodTypeId, Comment, PricingPriority FROM [dbo].[CustomerPricingPeriod]"
         Dim strWhere As String = ""
         Using myDbCommand As DbCommand = mSysArgs.CreateCommand(mDb, Me.mDbTransaction, filterArgs, strSelect, strWhere)
-            datTable = mSysArgs.ExecuteDataTable(mDbTransaction, myDbCommand)
+            datTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
         End Using
         Dim pricingPeriods As New List(Of CustomerPricingPeriod)
         For Each row As DataRow In datTable.Rows
@@ -1153,7 +1153,7 @@ Public Class CustomerPricingPeriod
         Dim strWhere As String = Data.CreateWhereFromArrayList(filterArgs)
         Dim datTable As DataTable
         Using myDbCommand As DbCommand = mSysArgs.CreateCommand(mDb, Me.mDbTransaction, filterArgs, strSelect, strWhere, strSelectOrderBy, strOptionalWhere)
-            datTable = mSysArgs.ExecuteDataTable(mDbTransaction, myDbCommand)
+            datTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
         End Using
         Return datTable
     End Function
@@ -1229,7 +1229,7 @@ Public Class CustomerPricingPeriod
         Dim strSelect As String = "SELECT  CustomerPricingPeriodId, StartDate, EndDate, DeletedDate, CreatedDateTime, ConcurTimeStamp, PricingPeriodTypeId, Comment, PricingPriority FROM [dbo].[CustomerPricingPeriod]"
         Dim strWhere As String = ""
         Using myDbCommand As DbCommand = mSysArgs.CreateCommand(mDb, Me.mDbTransaction, filterArgs, strSelect, strWhere)
-            datTable = mSysArgs.ExecuteDataTable(mDbTransaction, myDbCommand)
+            datTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
         End Using
         Dim pricingPeriods As New List(Of CustomerPricingPeriod)
         For Each row As DataRow In datTable.Rows

@@ -449,7 +449,7 @@ Required(ErrorMessage:="Pallet is required"), _
                     Dim myDbCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
                     ' Zero affected rows means the WHERE clause on id and timestamp found nothing.
                     ' ReOpenRequired tells the caller to reload the record before trying again.
-                    If mSysArgs.ExecuteNonQuery(mDbTransaction, myDbCommand) = 0 Then
+                    If Torvovia.Core.Data.ExecuteNonQuery(mSysArgs, mDbTransaction, myDbCommand) = 0 Then
                         ReOpenRequired = True
                         Return New MethodResult(IMethodResult.MethodResultStatus.ConcurrencyFail)
                     End If
@@ -707,7 +707,7 @@ Required(ErrorMessage:="Pallet is required"), _
                         .Id = CInt(value)
                     End With
                     Using myDbCommand As DbCommand = Me.CreateDeleteDbCommand(CType(myfilterArgs, IFilterArguments))
-                        mSysArgs.ExecuteNonQuery(mDbTransaction, myDbCommand)
+                        Torvovia.Core.Data.ExecuteNonQuery(mSysArgs, mDbTransaction, myDbCommand)
                     End Using
 
                     ' These flags and the audit entry are set only after the delete command has
@@ -847,7 +847,7 @@ Required(ErrorMessage:="Pallet is required"), _
             " FROM [dbo].[DespatchAllocatePallet]"
         Dim myWhereSql As String = String.Empty
         Using myDbCommand As DbCommand = mDb.CreateCommand(mDbTransaction, filterArgs, mySql, myWhereSql)
-            datTable = mSysArgs.ExecuteDataTable(mDbTransaction, myDbCommand)
+            datTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
         End Using
         For Each currentRow As DataRow In datTable.Rows
             CurrentRecord = New DespatchAllocatePallet(mSysArgs, mDbTransaction)
@@ -898,7 +898,7 @@ Required(ErrorMessage:="Pallet is required"), _
         End Select
         Dim myWhereSql As String = Data.CreateWhereFromArrayList(filterArgs)
         Using myDbCommand As DbCommand = mDb.CreateCommand(mDbTransaction, filterArgs, mySql, myWhereSql, mySqlOrderBy, myOptionalJoins)
-            Return mSysArgs.ExecuteDataTable(mDbTransaction, myDbCommand)
+            Return Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
         End Using
     End Function
 
@@ -1031,7 +1031,7 @@ Required(ErrorMessage:="Pallet is required"), _
             " FROM [dbo].[DespatchAllocatePallet]"
         Dim myWhereSql As String = String.Empty
         Using myDbCommand As DbCommand = mDb.CreateCommand(mDbTransaction, filterArgs, mySql, myWhereSql)
-            datTable = mSysArgs.ExecuteDataTable(mDbTransaction, myDbCommand)
+            datTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
         End Using
         For Each currentRow As DataRow In datTable.Rows
             CurrentRecord = New DespatchAllocatePallet(mSysArgs, mDbTransaction)

@@ -428,7 +428,7 @@ Public Class InwardsReceiptPackagaingMaterialSummary
                     dbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
 
 
-                    Dim lRowsAffected As Integer = mSysArgs.ExecuteNonQuery(mDbTransaction, dbCommand)
+                    Dim lRowsAffected As Integer = Torvovia.Core.Data.ExecuteNonQuery(mSysArgs, mDbTransaction, dbCommand)
 
                     ' ExecuteNonQuery counts rows changed by the INSERT or UPDATE; the trailing
                     ' SELECTs only assign variables. Zero means the WHERE on key and timestamp
@@ -719,7 +719,7 @@ Public Class InwardsReceiptPackagaingMaterialSummary
             End With
 
             Using dbCommand As DbCommand = CreateDeleteDbCommand(filterArgs)
-                Dim lRowsAffected As Integer = mSysArgs.ExecuteNonQuery(mDbTransaction, dbCommand)
+                Dim lRowsAffected As Integer = Torvovia.Core.Data.ExecuteNonQuery(mSysArgs, mDbTransaction, dbCommand)
             End Using
 
             ' This is set only after the delete command has run, so the audit and broadcast that
@@ -879,7 +879,7 @@ Public Class InwardsReceiptPackagaingMaterialSummary
         Dim strSort As String = String.Empty
         Dim dataTable As DataTable
         Using dbCommand As DbCommand = Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, strSQL, strSort)
-            dataTable = mSysArgs.ExecuteDataTable(mDbTransaction, dbCommand)
+            dataTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, dbCommand)
         End Using
         For Each dr As System.Data.DataRow In dataTable.Rows
             Dim dat As New InwardsReceiptPackagaingMaterialSummary(mSysArgs, mDbTransaction)
@@ -927,7 +927,7 @@ Public Class InwardsReceiptPackagaingMaterialSummary
 
         Dim datTable As DataTable
         Using dbCommand As DbCommand = Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, strSelect, strWhere, strOrderBy, strGroupBy)
-            datTable = mSysArgs.ExecuteDataTable(mDbTransaction, dbCommand)
+            datTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, dbCommand)
         End Using
 
         Return datTable 'list
@@ -1051,7 +1051,7 @@ Public Class InwardsReceiptPackagaingMaterialSummary
         Dim strSort As String = String.Empty
         Dim dataTable As DataTable
         Using dbCommand As DbCommand = Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, strSQL, strSort)
-            dataTable = mSysArgs.ExecuteDataTable(mDbTransaction, dbCommand)
+            dataTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, dbCommand)
         End Using
         For Each dr As System.Data.DataRow In dataTable.Rows
             Dim dat As New InwardsReceiptPackagaingMaterialSummary(mSysArgs, mDbTransaction)

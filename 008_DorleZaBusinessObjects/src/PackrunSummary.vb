@@ -718,7 +718,7 @@ Public Class PackrunSummary
                     ' flag reset just above is the value that gets written.
                     Dim dbCommand As System.Data.Common.DbCommand = Me.SaveRecordDbCommandCreate(mDb, mbIsNew)
 
-                    Dim rowsAffected As Integer = mSysArgs.ExecuteNonQuery(mDbTransaction, dbCommand)
+                    Dim rowsAffected As Integer = Torvovia.Core.Data.ExecuteNonQuery(mSysArgs, mDbTransaction, dbCommand)
 
                     ' The UPDATE matches only while both PackrunSummaryId and ConcurTimeStamp
                     ' still equal the values this object loaded. Zero rows means the row
@@ -1013,7 +1013,7 @@ Public Class PackrunSummary
                         .ID("=") = CInt(value)
                     End With
                     Using myDbCommand As Common.DbCommand = CreateDeleteDbCommand(f)
-                        mSysArgs.ExecuteNonQuery(mDbTransaction, myDbCommand)
+                        Torvovia.Core.Data.ExecuteNonQuery(mSysArgs, mDbTransaction, myDbCommand)
                     End Using
 
 
@@ -1158,7 +1158,7 @@ Public Class PackrunSummary
         Dim objSummary As PackrunSummary
         Using myDbCommand As Common.DbCommand =
                 Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, tBegSql, tEndWhereSql)
-            tmpDataTable = mSysArgs.ExecuteDataTable(mDbTransaction, myDbCommand)
+            tmpDataTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
         End Using
 
         For Each dr As DataRow In tmpDataTable.Rows
@@ -1207,7 +1207,7 @@ Public Class PackrunSummary
                 tEndWhereSql = CreateWhereFromArrayList(filterArgs)
                 Using myDbCommand As Common.DbCommand =
                     Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, tBegSql, tEndWhereSql, tEndSql, tGroupSql)
-                    tList = mSysArgs.ExecuteDataTable(mDbTransaction, myDbCommand)
+                    tList = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
                 End Using
         End Select
 
@@ -1357,7 +1357,7 @@ Public Class PackrunSummary
         Dim objSummary As PackrunSummary
         Using myDbCommand As Common.DbCommand =
                 Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, tBegSql, tEndWhereSql)
-            tmpDataTable = mSysArgs.ExecuteDataTable(mDbTransaction, myDbCommand)
+            tmpDataTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
         End Using
 
         For Each dr As DataRow In tmpDataTable.Rows
@@ -1626,7 +1626,7 @@ Public Class PackrunSummary
                                                   String.Join(",", batch))
 
                 Dim command As System.Data.Common.DbCommand = mDb.GetSqlStringCommand(sql)
-                Dim rowsAffected As Integer = mSysArgs.ExecuteNonQuery(mDbTransaction, command)
+                Dim rowsAffected As Integer = Torvovia.Core.Data.ExecuteNonQuery(mSysArgs, mDbTransaction, command)
             Next
             Return New MethodResult(MethodResultStatus.ok)
         Catch ex As Exception

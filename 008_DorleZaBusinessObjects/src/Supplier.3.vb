@@ -59,7 +59,7 @@ Partial Public Class Supplier
                 Try
                     myDbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
                     'Execute SQL Statement for Supplier
-                    If (mSysArgs.ExecuteNonQuery(mDbTransaction, myDbCommand)) = 0 Then
+                    If (Torvovia.Core.Data.ExecuteNonQuery(mSysArgs, mDbTransaction, myDbCommand)) = 0 Then
                         ' Zero rows means the row no longer matches its Id and loaded stamp.
                         ' ReOpenRequired tells the caller to reload before saving again.
                         ReOpenRequired = True
@@ -484,7 +484,7 @@ Partial Public Class Supplier
                     End With
                     Using myCmd As System.Data.Common.DbCommand = CreateDeleteDbCommand(fa)
                         ' The affected row count is not checked here.
-                        mSysArgs.ExecuteNonQuery(mDbTransaction, myCmd)
+                        Torvovia.Core.Data.ExecuteNonQuery(mSysArgs, mDbTransaction, myCmd)
                     End Using
 
                     ' This is set before the audit is written.

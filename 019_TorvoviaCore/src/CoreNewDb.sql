@@ -580,4 +580,10 @@ INSERT INTO [Core].[OutputSubscriptionDataFormat] ([OutputSubscriptionDataFormat
 VALUES ('GEN', 'Generic'), ('PRE', 'Pre-saved Report Criteria');
 INSERT INTO [Core].[ApplicationMetricActivity] ([ActivityName])
 VALUES ('Started'), ('Shown'), ('Closed'), ('User Logged In'), ('User Logged Off');
+INSERT INTO [Core].[ReportCriteriaGroup] ([ReportCriteriaGroupID], [ReportCriteriaGroupName], [ReportCriteriaGroupSortOrder])
+VALUES ('5C1E0B6A-2F4D-4E8B-9A3C-7D1F2E3B4A50', 'Core Reports', 1);
+INSERT INTO [Core].[ReportCriteriaControl] ([ReportCriteriaControlID], [ReportTitle], [ProcessAssemblyName], [ProcessTypeName], [ReportCriteriaGroupID], [ReportCriteriaControlSortOrder])
+VALUES ('02253F45-0B48-4D4A-8DA5-B2D24EC7B41E', 'Application Log', 'TorvoviaWinUI', 'Torvovia.WinUI.AppLogReportCriteria', '5C1E0B6A-2F4D-4E8B-9A3C-7D1F2E3B4A50', 1),
+  ('81E74927-8AE6-442F-B23D-7EFF7C36159D', 'Error Log', 'TorvoviaWinUI', 'Torvovia.WinUI.ErrorLogReportCriteria', '5C1E0B6A-2F4D-4E8B-9A3C-7D1F2E3B4A50', 2),
+  ('DE87C9A1-5EE5-4875-BFCB-574085C1BF7E', 'Application Metrics', 'TorvoviaWinUI', 'Torvovia.WinUI.ApplicationMetricsCriteria', '5C1E0B6A-2F4D-4E8B-9A3C-7D1F2E3B4A50', 3);
 GO

@@ -26,7 +26,6 @@ Partial Class BaseEditUserControl
         '
         'ErrProvider1
         '
-        Me.ErrProvider1.BlinkRate = 0
         Me.ErrProvider1.BlinkStyle = System.Windows.Forms.ErrorBlinkStyle.NeverBlink
         Me.ErrProvider1.ContainerControl = Me
         '

@@ -253,7 +253,6 @@ Partial Class ErrorLogEdit
 		'
 		'ErrorProvider1
 		'
-		Me.ErrorProvider1.BlinkRate = 0
 		Me.ErrorProvider1.BlinkStyle = System.Windows.Forms.ErrorBlinkStyle.NeverBlink
 		Me.ErrorProvider1.ContainerControl = Me
 		'

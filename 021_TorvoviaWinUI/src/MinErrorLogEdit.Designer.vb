@@ -242,7 +242,6 @@ Partial Class MinErrorLogEdit
         '
         'ErrorProvider1
         '
-        Me.ErrorProvider1.BlinkRate = 0
         Me.ErrorProvider1.BlinkStyle = System.Windows.Forms.ErrorBlinkStyle.NeverBlink
         Me.ErrorProvider1.ContainerControl = Me
         '

@@ -21,7 +21,6 @@ Partial Class RsBaseLayoutEditControl
         Me.ErrProvider1 = New System.Windows.Forms.ErrorProvider(Me.components)
         CType(Me.ErrProvider1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
-        Me.ErrProvider1.BlinkRate = 0
         Me.ErrProvider1.BlinkStyle = System.Windows.Forms.ErrorBlinkStyle.NeverBlink
         Me.ErrProvider1.ContainerControl = Me
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)

@@ -101,7 +101,6 @@ Partial Class rsDapLookupControl
         '
         'ErrProvLookUp
         '
-        Me.ErrProvLookUp.BlinkRate = 0
         Me.ErrProvLookUp.BlinkStyle = System.Windows.Forms.ErrorBlinkStyle.NeverBlink
         Me.ErrProvLookUp.ContainerControl = Me
         '

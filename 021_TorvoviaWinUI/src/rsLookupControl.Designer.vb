@@ -127,7 +127,6 @@ Partial Class rsLookupControl
         '
         'ErrProvLookUp
         '
-        Me.ErrProvLookUp.BlinkRate = 0
         Me.ErrProvLookUp.BlinkStyle = System.Windows.Forms.ErrorBlinkStyle.NeverBlink
         Me.ErrProvLookUp.ContainerControl = Me
         '

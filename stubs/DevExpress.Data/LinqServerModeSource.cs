@@ -7,7 +7,7 @@ using System.Linq;
 
 namespace DevExpress.Data.Linq
 {
-    public class LinqServerModeSource : Component, IListSource
+    public class LinqServerModeSource : Component, IListSource, ISupportInitialize
     {
         public Type ElementType { get; set; }
 
@@ -22,5 +22,8 @@ namespace DevExpress.Data.Linq
                 foreach (var item in QueryableSource) list.Add(item);
             return list;
         }
+
+        public void BeginInit() { }
+        public void EndInit() { }
     }
 }

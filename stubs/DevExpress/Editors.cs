@@ -176,7 +176,7 @@ namespace DevExpress.XtraEditors
     {
         bool showCaption = true;
         public GroupControl() { ((Panel)this).BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle; Padding = new Padding(2, CaptionHeight, 2, 2); AppearanceCaption.Changed += (s, e) => Invalidate(); }
-        int CaptionHeight => showCaption ? (int)Math.Ceiling((AppearanceCaption.Font ?? Font).GetHeight()) + 6 : 2;
+        int CaptionHeight => showCaption ? (int)Math.Ceiling(((AppearanceCaption.Options.UseFont ? AppearanceCaption.Font : Font)).GetHeight()) + 6 : 2;
         public AppearanceObject AppearanceCaption { get; } = new AppearanceObject();
         public GroupControlImageOptions CaptionImageOptions { get; } = new GroupControlImageOptions();
         public bool ShowCaption { get => showCaption; set { showCaption = value; Padding = new Padding(2, CaptionHeight, 2, 2); Invalidate(); } }
@@ -191,7 +191,7 @@ namespace DevExpress.XtraEditors
             var r = new Rectangle(0, 0, Width, CaptionHeight - 1);
             using (var b = new SolidBrush(SystemColors.ControlLight)) e.Graphics.FillRectangle(b, r);
             var flags = TextFormatFlags.VerticalCenter | TextFormatFlags.EndEllipsis | (AppearanceCaption.TextOptions.HAlignment == HorzAlignment.Center ? TextFormatFlags.HorizontalCenter : TextFormatFlags.Left);
-            TextRenderer.DrawText(e.Graphics, Text, AppearanceCaption.Font ?? Font, new Rectangle(4, 0, Width - 8, CaptionHeight - 1), ForeColor, flags);
+            TextRenderer.DrawText(e.Graphics, Text, (AppearanceCaption.Options.UseFont ? AppearanceCaption.Font : Font), new Rectangle(4, 0, Width - 8, CaptionHeight - 1), ForeColor, flags);
         }
     }
 
@@ -342,6 +342,7 @@ namespace DevExpress.XtraEditors
             set
             {
                 if (Equals(editValue, value) && !(value is IList)) return;
+                if (properties.IsLoading) { OldEditValue = editValue; editValue = value; if (!updating) RefreshDisplay(); return; }
                 var e = new ChangingEventArgs(editValue, value);
                 EditValueChanging?.Invoke(this, e);
                 if (e.Cancel || !properties.RaiseEditValueChanging(this, e)) { RefreshDisplay(); return; }
@@ -575,7 +576,7 @@ namespace DevExpress.XtraEditors
         }
         protected override string DisplayTextFor(object value)
         {
-            if (!(value is DateTime d) || d == Properties.NullDate) return "";
+            if (!(value is DateTime d) || Equals(d, Properties.NullDate)) return "";
             try { return Format.Contains("{") ? string.Format(Format, d) : d.ToString(Format); } catch (FormatException) { return d.ToShortDateString(); }
         }
         protected override Control CreatePopupControl()
@@ -886,7 +887,7 @@ namespace DevExpress.XtraEditors
         protected override void RefreshDisplay()
         {
             syncing = true;
-            try { var before = CheckBox.CheckState; CheckBox.CheckState = CheckState; if (before != CheckBox.CheckState && !IsUpdatingFromUser) { CheckedChanged?.Invoke(this, EventArgs.Empty); CheckStateChanged?.Invoke(this, EventArgs.Empty); } }
+            try { var before = CheckBox.CheckState; CheckBox.CheckState = CheckState; if (before != CheckBox.CheckState && !IsUpdatingFromUser && !Properties.IsLoading) { CheckedChanged?.Invoke(this, EventArgs.Empty); CheckStateChanged?.Invoke(this, EventArgs.Empty); } }
             finally { syncing = false; }
         }
         protected internal override void OnPropertiesChanged() { base.OnPropertiesChanged(); CheckBox.Text = Properties.Caption; CheckBox.ThreeState = Properties.AllowGrayed; CheckBox.AutoCheck = !Properties.ReadOnly; }

@@ -311,7 +311,9 @@ namespace DevExpress.XtraEditors.Repository
         bool readOnly;
         internal BaseEdit OwnerEdit { get; set; }
         internal void OnPropertiesChanged() { if (initCount == 0) OwnerEdit?.OnPropertiesChanged(); }
-        int initCount;
+        int initCount, loadCount;
+        // Between BeginInit and EndInit (designer initialisation) the editor raises no change events.
+        internal bool IsLoading => loadCount > 0;
         public string Name { get; set; } = "";
         public object Tag { get; set; }
         public bool AutoHeight { get; set; } = true;
@@ -347,8 +349,8 @@ namespace DevExpress.XtraEditors.Repository
         public virtual BaseEdit CreateEditor() => new TextEdit();
         public void BeginUpdate() => initCount++;
         public void EndUpdate() { if (initCount > 0) initCount--; OnPropertiesChanged(); }
-        public void BeginInit() => initCount++;
-        public void EndInit() { if (initCount > 0) initCount--; OnPropertiesChanged(); }
+        public void BeginInit() { initCount++; loadCount++; }
+        public void EndInit() { if (initCount > 0) initCount--; if (loadCount > 0) loadCount--; OnPropertiesChanged(); }
         public void ForceInitialize() => OnPropertiesChanged();
     }
 
@@ -494,7 +496,7 @@ namespace DevExpress.XtraEditors.Repository
 
     public class RepositoryItemDateEdit : RepositoryItemPopupBase
     {
-        public DateTime NullDate { get; set; } = DateTime.MinValue;
+        public object NullDate { get; set; } = DateTime.MinValue;
         public string EditMask { get => Mask.EditMask; set => Mask.EditMask = value; }
         public DefaultBoolean CalendarTimeEditing { get; set; }
         public RepositoryItemTimeEdit CalendarTimeProperties { get; } = new RepositoryItemTimeEdit();

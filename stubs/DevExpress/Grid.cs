@@ -148,7 +148,7 @@ namespace DevExpress.XtraGrid
         public object DataSource
         {
             get => dataSource;
-            set { dataSource = value; if (initCount == 0) mainView?.Bind(); DataSourceChanged?.Invoke(this, EventArgs.Empty); }
+            set { dataSource = value; if (mainView != null) mainView.dataSourceSet = true; if (initCount == 0) mainView?.Bind(); DataSourceChanged?.Invoke(this, EventArgs.Empty); }
         }
         public string DataMember { get; set; } = "";
         public new event EventHandler DataSourceChanged;
@@ -199,7 +199,7 @@ namespace DevExpress.XtraGrid
         public void BeginUpdate() => initCount++;
         public void EndUpdate() { if (initCount > 0) initCount--; if (initCount == 0) mainView?.Bind(); }
         public void BeginInit() => initCount++;
-        public void EndInit() { if (initCount > 0) initCount--; if (initCount == 0) mainView?.Bind(); }
+        public void EndInit() { if (initCount > 0) initCount--; if (initCount == 0) mainView?.InitBind(); }
         public void ExportToXlsx(string path) => mainView?.ExportToXlsx(path);
         public void ExportToXlsx(string path, XtraPrinting.XlsxExportOptions options) => mainView?.ExportToXlsx(path);
         public void ExportToXlsx(Stream stream) => mainView?.ExportToXlsx(stream);
@@ -553,6 +553,8 @@ namespace DevExpress.XtraGrid.Views.Base
     public class BaseView : Component, ISupportInitialize
     {
         internal GridControl gridControl; internal int updateCount;
+        // Set when the GridControl is given a data source: the next binding fills an empty Columns from it.
+        internal bool dataSourceSet = true;
         public BaseView() { }
         public BaseView(GridControl grid) { SetGridControl(grid); }
         internal virtual void SetGridControl(GridControl grid) { gridControl = grid; }
@@ -583,7 +585,8 @@ namespace DevExpress.XtraGrid.Views.Base
         internal void RaiseMouseDown(MouseEventArgs e) => MouseDown?.Invoke(this, e);
         internal void RaiseMouseUp(MouseEventArgs e) => MouseUp?.Invoke(this, e);
         internal void RaiseMouseWheel(MouseEventArgs e) => MouseWheel?.Invoke(this, e);
-        protected void RaiseLayout() => Layout?.Invoke(this, EventArgs.Empty);
+        bool initializing;
+        protected void RaiseLayout() { if (!initializing) Layout?.Invoke(this, EventArgs.Empty); }
         protected void RaiseDataSourceChanged() => DataSourceChanged?.Invoke(this, EventArgs.Empty);
         internal virtual void Bind() { }
         public virtual void RefreshData() => Bind();
@@ -592,7 +595,9 @@ namespace DevExpress.XtraGrid.Views.Base
         public void BeginDataUpdate() => BeginUpdate();
         public void EndDataUpdate() => EndUpdate();
         public void BeginInit() => updateCount++;
-        public void EndInit() { if (updateCount > 0) updateCount--; if (updateCount == 0) Bind(); }
+        // Binds once the designer is done; the initial binding is no layout change, so Layout is not raised.
+        public void EndInit() { if (updateCount > 0) updateCount--; if (updateCount == 0) InitBind(); }
+        internal void InitBind() { initializing = true; try { Bind(); } finally { initializing = false; } }
         public void LayoutChanged() => Bind();
         public void Invalidate() => gridControl?.Grid.Invalidate();
         public virtual void SaveLayoutToXml(string path) { }

@@ -106,7 +106,8 @@ namespace DevExpress.XtraGrid.Views.Base
                     RaiseDataSourceChanged();
                 }
                 var props = Source.GetItemProperties(null);
-                if (Columns.Count == 0 && OptionsBehavior.AutoPopulateColumns && gridControl.DataSource != null) PopulateColumnsCore(props);
+                if (Columns.Count == 0 && OptionsBehavior.AutoPopulateColumns && gridControl.DataSource != null && dataSourceSet) PopulateColumnsCore(props);
+                dataSourceSet = false;
                 foreach (var c in Columns) { var p = props?.Find(c.FieldName, true); if (p != null) c.ColumnType = p.PropertyType; }
                 var signature = string.Join("|", Columns.Select(c => $"{c.FieldName};{c.Caption};{c.Visible};{c.VisibleIndex};{c.Width};{c.ColumnEdit?.GetHashCode()};{c.OptionsColumn.AllowEdit};{c.OptionsColumn.ReadOnly};{c.ColumnType}"));
                 if (signature != columnSignature || g.Columns.Count == 0)

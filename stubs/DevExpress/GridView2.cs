@@ -216,7 +216,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             if (app.Options.UseBackColor) e.CellStyle.BackColor = app.BackColor;
             e.PaintBackground(e.ClipBounds, (e.State & DataGridViewElementStates.Selected) != 0);
             var fore = (e.State & DataGridViewElementStates.Selected) != 0 ? e.CellStyle.SelectionForeColor : app.Options.UseForeColor ? app.ForeColor : e.CellStyle.ForeColor;
-            TextRenderer.DrawText(e.Graphics, args.DisplayText, app.Font ?? e.CellStyle.Font, e.CellBounds, fore, TextFormatFlags.VerticalCenter | TextFormatFlags.EndEllipsis | TextFormatFlags.LeftAndRightPadding);
+            TextRenderer.DrawText(e.Graphics, args.DisplayText, app.Options.UseFont ? app.Font : e.CellStyle.Font, e.CellBounds, fore, TextFormatFlags.VerticalCenter | TextFormatFlags.EndEllipsis | TextFormatFlags.LeftAndRightPadding);
             e.Handled = true;
         }
         protected override void OnRowCellClick(int rowIndex, int columnIndex)

@@ -128,7 +128,7 @@ namespace DevExpress.XtraWaitForm
         readonly Label caption = new Label { Dock = DockStyle.Top, Height = 18, Font = new Font(Control.DefaultFont, FontStyle.Bold) };
         readonly Label description = new Label { Dock = DockStyle.Top, Height = 18 };
         readonly ProgressBar bar = new ProgressBar { Dock = DockStyle.Top, Style = ProgressBarStyle.Marquee, Height = 12 };
-        public ProgressPanel() { Controls.Add(bar); Controls.Add(description); Controls.Add(caption); Caption = "Please Wait"; Description = "Loading ..."; Size = new Size(246, 66); }
+        public ProgressPanel() { SetStyle(ControlStyles.SupportsTransparentBackColor, true); Controls.Add(bar); Controls.Add(description); Controls.Add(caption); Caption = "Please Wait"; Description = "Loading ..."; Size = new Size(246, 66); }
         public string Caption { get => caption.Text; set => caption.Text = value; }
         public string Description { get => description.Text; set => description.Text = value; }
         public bool ShowCaption { get => caption.Visible; set => caption.Visible = value; }
@@ -267,7 +267,7 @@ namespace DevExpress.XtraGauges.Win.Gauges.Circular
 {
     using DevExpress.XtraGauges.Core.Base;
     using DevExpress.XtraGauges.Core.Model;
-    public class ArcScaleComponent : Component
+    public class ArcScaleComponent : Component, ISupportInitialize
     {
         public string Name { get; set; } = "";
         public ScaleAppearance AppearanceScale { get; } = new ScaleAppearance();
@@ -286,9 +286,11 @@ namespace DevExpress.XtraGauges.Win.Gauges.Circular
         float value;
         public float Value { get => value; set { this.value = value; Gauge?.Owner?.Invalidate(); } }
         internal CircularGauge Gauge;
+        public void BeginInit() { }
+        public void EndInit() { }
     }
-    public class ArcScaleNeedleComponent : Component { public string Name { get; set; } = ""; public ArcScaleComponent ArcScale { get; set; } public NeedleShapeType ShapeType { get; set; } public float StartOffset { get; set; } public int ZOrder { get; set; } }
-    public class ArcScaleBackgroundLayerComponent : Component { public string Name { get; set; } = ""; public ArcScaleComponent ArcScale { get; set; } public PointF2D ScaleCenterPos { get; set; } public BackgroundLayerShapeType ShapeType { get; set; } public SizeF Size { get; set; } public int ZOrder { get; set; } }
+    public class ArcScaleNeedleComponent : Component, ISupportInitialize { public string Name { get; set; } = ""; public ArcScaleComponent ArcScale { get; set; } public NeedleShapeType ShapeType { get; set; } public float StartOffset { get; set; } public int ZOrder { get; set; } public void BeginInit() { } public void EndInit() { } }
+    public class ArcScaleBackgroundLayerComponent : Component, ISupportInitialize { public string Name { get; set; } = ""; public ArcScaleComponent ArcScale { get; set; } public PointF2D ScaleCenterPos { get; set; } public BackgroundLayerShapeType ShapeType { get; set; } public SizeF Size { get; set; } public int ZOrder { get; set; } public void BeginInit() { } public void EndInit() { } }
     public class ArcScaleComponentCollection : List<ArcScaleComponent> { public void AddRange(ArcScaleComponent[] items) => base.AddRange(items); }
     public class CircularGauge : Component, Base.IGauge, ISupportInitialize
     {

@@ -384,6 +384,7 @@ namespace DevExpress.XtraTreeList
         }
         public void RefreshNode(TreeListNode node)
         {
+            if (node == null) return;
             var cols = Columns.Where(c => c.Visible).OrderBy(c => c.VisibleIndex).ToList();
             if (cols.Count == 0 && Columns.Count > 0) cols.Add(Columns[0]);
             node.View.Text = string.Join("   ", cols.Select(c => node.GetDisplayText(c)));

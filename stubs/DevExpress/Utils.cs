@@ -61,7 +61,7 @@ namespace DevExpress.Utils
         public Color BackColor2 { get; set; }
         public Color ForeColor { get => foreColor; set { foreColor = value; Options.UseForeColor = true; Changed?.Invoke(this, EventArgs.Empty); } }
         public Color BorderColor { get; set; }
-        public Font Font { get => font; set { font = value; Options.UseFont = true; Changed?.Invoke(this, EventArgs.Empty); } }
+        public Font Font { get => font ?? Control.DefaultFont; set { font = value; Options.UseFont = true; Changed?.Invoke(this, EventArgs.Empty); } }
         public FontStyle FontStyleDelta { get; set; }
         public AppearanceOptions Options { get; } = new AppearanceOptions();
         public TextOptions TextOptions { get; } = new TextOptions();
@@ -232,7 +232,9 @@ namespace DevExpress.Utils
         public ImageCollection() { }
         public ImageCollection(IContainer container) { container?.Add(this); }
         public ImageCollectionImages Images => new ImageCollectionImages(list);
-        public Size ImageSize { get => list.ImageSize; set => list.ImageSize = value; }
+        Size imageSize = new Size(16, 16);
+        // The backing ImageList holds at most 256 x 256; a larger size is kept here and the list's images are scaled to fit.
+        public Size ImageSize { get => imageSize; set { imageSize = value; list.ImageSize = new Size(Math.Min(256, value.Width), Math.Min(256, value.Height)); } }
         public ImageCollectionStreamer ImageStream { get; set; }
         public ImageList ImageList => list;
         public void InsertGalleryImage(string name, string galleryPath, Image image, int index)
@@ -250,7 +252,7 @@ namespace DevExpress.Utils
         readonly List<Svg.SvgImage> items = new List<Svg.SvgImage>();
         public SvgImageCollection() { }
         public SvgImageCollection(IContainer container) { container?.Add(this); }
-        public void Add(string name, Svg.SvgImage image) { image.Name = name; items.Add(image); }
+        public void Add(string name, Svg.SvgImage image) { image = image ?? new Svg.SvgImage(); image.Name = name; items.Add(image); }
         public void Add(string name, string uri) => items.Add(new Svg.SvgImage { Name = name, Uri = uri });
         public Svg.SvgImage this[int index] => items[index];
         public Svg.SvgImage this[string name] => items.Find(i => i.Name == name);
@@ -392,7 +394,9 @@ namespace DevExpress.Utils.Svg
         public double Width { get; set; } = 16;
         public double Height { get; set; } = 16;
         public static SvgImage FromFile(string path) => new SvgImage { Uri = path };
-        public static SvgImage FromStream(System.IO.Stream stream) => new SvgImage();
+        public SvgImage() { }
+        public SvgImage(System.IO.Stream stream) { var m = new System.IO.MemoryStream(); stream.CopyTo(m); Data = m.ToArray(); }
+        public static SvgImage FromStream(System.IO.Stream stream) => new SvgImage(stream);
         public byte[] Data { get; private set; }
         public static implicit operator SvgImage(byte[] data) => data == null ? null : new SvgImage { Data = data };
         public Image Render(object palette) => new Bitmap((int)Width, (int)Height);

@@ -102,7 +102,6 @@ Partial Class BaseLayoutEditForm
         ' 
         ' ErrProvider1
         ' 
-        ErrProvider1.BlinkRate = 0
         ErrProvider1.BlinkStyle = ErrorBlinkStyle.NeverBlink
         ErrProvider1.ContainerControl = Me
         ' 

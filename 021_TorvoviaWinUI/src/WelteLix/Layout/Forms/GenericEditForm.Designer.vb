@@ -130,7 +130,6 @@ Partial Class GenericEditForm
         '
         'ErrProvider1
         '
-        Me.ErrProvider1.BlinkRate = 0
         Me.ErrProvider1.BlinkStyle = System.Windows.Forms.ErrorBlinkStyle.NeverBlink
         Me.ErrProvider1.ContainerControl = Me
         '

@@ -146,7 +146,7 @@ namespace DevExpress.XtraGrid.Views.Base
                     dc = new DataGridViewComboBoxColumn { DataSource = le.GetList(), DisplayMember = le.DisplayMember, ValueMember = le.ValueMember, DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing, FlatStyle = FlatStyle.Flat };
                 else if (edit is RepositoryItemComboBox cb && !(edit is RepositoryItemImageComboBox)) { var cc = new DataGridViewComboBoxColumn { DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing, FlatStyle = FlatStyle.Flat }; foreach (var i in cb.Items) cc.Items.Add(i); dc = cc; }
                 else if (edit == null && (c.ColumnType == typeof(bool) || c.ColumnType == typeof(bool?))) dc = new DataGridViewCheckBoxColumn();
-                else if (edit == null && (c.ColumnType == typeof(byte[]) || typeof(Image).IsAssignableFrom(c.ColumnType))) dc = new DataGridViewImageColumn { ImageLayout = DataGridViewImageCellLayout.Zoom };
+                else if (edit == null && (c.ColumnType == typeof(byte[]) || typeof(Image).IsAssignableFrom(c.ColumnType))) dc = new DataGridViewImageColumn { ImageLayout = DataGridViewImageCellLayout.Zoom, CellTemplate = new PictureCell() };
                 else dc = new DataGridViewTextBoxColumn();
                 dc.Name = string.IsNullOrEmpty(c.Name) ? c.FieldName : c.Name;
                 dc.DataPropertyName = c.UnboundType == UnboundColumnType.Bound ? c.FieldName : "";
@@ -571,4 +571,14 @@ namespace DevExpress.Utils
         public string PreviousVersion { get; }
     }
     public delegate void LayoutAllowEventHandler(object sender, LayoutAllowEventArgs e);
+
+    // A picture cell: bytes that are no image (a row version, say) show blank, as a picture editor does.
+    class PictureCell : DataGridViewImageCell
+    {
+        protected override object GetFormattedValue(object value, int rowIndex, ref DataGridViewCellStyle cellStyle, TypeConverter valueTypeConverter, TypeConverter formattedValueTypeConverter, DataGridViewDataErrorContexts context)
+        {
+            try { return base.GetFormattedValue(value, rowIndex, ref cellStyle, valueTypeConverter, formattedValueTypeConverter, context); }
+            catch (ArgumentException) { return null; }
+        }
+    }
 }

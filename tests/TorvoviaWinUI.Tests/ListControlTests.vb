@@ -1,0 +1,60 @@
+Imports Torvovia.Core
+Imports Torvovia.Interfaces
+Imports Xunit
+
+''' <summary>
+''' The framework's list screens on the Core business objects, against the SQL Server stand-in and
+''' under the virtual display that scripts/test provides.
+''' </summary>
+Public Class ListControlTests
+
+    ''' <summary>The group list with its buttons in reach of the test.</summary>
+    Private Class GroupList
+        Inherits Torvovia.WinUI.AppUserGroupListControl
+        Public Sub ClickAdd()
+            btnAdd.PerformClick()
+        End Sub
+        Public Sub ClickEdit()
+            btnEdit.PerformClick()
+        End Sub
+        Public Sub ClickRefresh()
+            btnRefresh.PerformClick()
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub AListControlsButtonsReachItsRefreshAddAndEditCode()
+        Dim coreApp As New CoreApplication(
+            $"Data Source=127.0.0.1,1433;Initial Catalog=UiTest{Guid.NewGuid().ToString("N").Substring(0, 8)};User ID=sa;Password=sa", False)
+        Assert.True(coreApp.Login("admin", "admin", False))
+        Dim winApp As New Torvovia.WinUI.Application(coreApp)
+
+        Using host As New Form
+            Dim list As New GroupList With {.Dock = DockStyle.Fill}
+            host.Controls.Add(list)
+            host.Show()
+            list.Init(coreApp.SysArgs)
+
+            list.ClickRefresh()
+            Assert.Equal(1, list.GridView.RowCount)
+            Assert.Equal("Administrators", list.GridView.GetRowCellValue(0, "Name"))
+
+            Dim group As New AppUserGroup(coreApp.SysArgs)
+            group.AddNew()
+            group.AppUserGroupName = "Graders"
+            Assert.Equal(IMethodResult.MethodResultStatus.Success, group.SaveRecord().Result)
+            list.ClickRefresh()
+            Assert.Equal(2, list.GridView.RowCount)
+
+            list.ClickAdd()
+            Assert.Equal(1, System.Windows.Forms.Application.OpenForms.OfType(Of Torvovia.WinUI.AppUserGroupEdit)().Count())
+            list.GridView.FocusedRowHandle = 0
+            list.ClickEdit()
+            Assert.Equal(2, System.Windows.Forms.Application.OpenForms.OfType(Of Torvovia.WinUI.AppUserGroupEdit)().Count())
+            For Each edit In System.Windows.Forms.Application.OpenForms.OfType(Of Torvovia.WinUI.AppUserGroupEdit)().ToList()
+                edit.Close()
+            Next
+        End Using
+    End Sub
+
+End Class

@@ -20,10 +20,13 @@ Public Class ListControlTests
         Public Sub ClickRefresh()
             btnRefresh.PerformClick()
         End Sub
+        Public Sub ClickDelete()
+            btnDelete.PerformClick()
+        End Sub
     End Class
 
     <Fact>
-    Public Sub AListControlsButtonsReachItsRefreshAddAndEditCode()
+    Public Sub AListControlsButtonsReachItsRefreshAddEditAndDeleteCode()
         Dim coreApp As New CoreApplication(
             $"Data Source=127.0.0.1,1433;Initial Catalog=UiTest{Guid.NewGuid().ToString("N").Substring(0, 8)};User ID=sa;Password=sa", False)
         Assert.True(coreApp.Login("admin", "admin", False))
@@ -54,6 +57,22 @@ Public Class ListControlTests
             For Each edit In System.Windows.Forms.Application.OpenForms.OfType(Of Torvovia.WinUI.AppUserGroupEdit)().ToList()
                 edit.Close()
             Next
+
+            ' Delete asks first: the confirmation is answered Yes as soon as it shows.
+            Dim answer As New Timer With {.Interval = 200}
+            AddHandler answer.Tick, Sub()
+                                        For Each f As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().ToList()
+                                            If f.Modal Then
+                                                answer.Stop()
+                                                f.DialogResult = DialogResult.Yes
+                                            End If
+                                        Next
+                                    End Sub
+            list.GridView.FocusedRowHandle = list.GridView.LocateByValue("Name", "Graders")
+            answer.Start()
+            list.ClickDelete()
+            list.ClickRefresh()
+            Assert.Equal(1, list.GridView.RowCount)
         End Using
     End Sub
 

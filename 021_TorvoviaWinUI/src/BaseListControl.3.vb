@@ -80,6 +80,7 @@ Partial Class BaseListControl
         _AllowReactivateDeletedItem = True
         _ShowDeletedDateControls = True
         mDeletedDateFieldName = "Deleted Date"
+        mDeletedDate = Today
         _ApplyGridViewRowStyle = False
         mAllowEnforcedDelete = False
         IsClosed = False

@@ -51,7 +51,7 @@ namespace DevExpress.XtraGrid.Views.Base
         public OptionsNavigation OptionsNavigation { get; } = new OptionsNavigation();
         public ViewFilter ActiveFilter { get; }
         public string FindFilterText { get; set; } = "";
-        public override object DataSource => Source.DataSource;
+        public override object DataSource => Source.DataSource is IListSource ? Source.List : Source.DataSource;
         public bool Editable => OptionsBehavior.Editable && !OptionsBehavior.ReadOnly;
         internal override void SetGridControl(GridControl grid)
         {

@@ -287,7 +287,7 @@ namespace DevExpress.XtraTreeList
         public ToolTipController ToolTipController { get; set; }
         public object MenuManager { get; set; }
         public AppearanceObject Appearance { get; } = new AppearanceObject();
-        public string ImageIndexFieldName { get; set; } = "";
+        public string ImageIndexFieldName { get; set; } = "ImageIndex";
         public string KeyFieldName { get; set; } = "ID";
         public string ParentFieldName { get; set; } = "ParentID";
         public object RootValue { get; set; } = 0;

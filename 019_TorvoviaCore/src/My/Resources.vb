@@ -12,12 +12,12 @@ Namespace My.Resources
         ''' Core.ReportCriteriaGroup; @AppUserID and @IsAdmin choose whose saved criteria are listed.
         ''' </summary>
         Friend ReadOnly Property SQL_ReportMenuControlTreeDataSource As String =
-            "SELECT Core.ReportCriteriaGroup.ReportCriteriaGroupID AS ID, NULL AS ParentID, Core.ReportCriteriaGroup.ReportCriteriaGroupName AS ReportName, 1 AS NodeType, Core.ReportCriteriaGroup.ReportCriteriaGroupSortOrder AS SortOrder " &
+            "SELECT Core.ReportCriteriaGroup.ReportCriteriaGroupID AS ID, NULL AS ParentID, Core.ReportCriteriaGroup.ReportCriteriaGroupName AS ReportName, 1 AS NodeType, Core.ReportCriteriaGroup.ReportCriteriaGroupSortOrder AS SortOrder, 0 AS ImageIndex " &
             "FROM Core.ReportCriteriaGroup WHERE Core.ReportCriteriaGroup.DeletedDate > GETDATE() {0} " &
-            "UNION ALL SELECT Core.ReportCriteriaControl.ReportCriteriaControlID, Core.ReportCriteriaControl.ReportCriteriaGroupID, Core.ReportCriteriaControl.ReportTitle, 2, Core.ReportCriteriaControl.ReportCriteriaControlSortOrder " &
+            "UNION ALL SELECT Core.ReportCriteriaControl.ReportCriteriaControlID, Core.ReportCriteriaControl.ReportCriteriaGroupID, Core.ReportCriteriaControl.ReportTitle, 2, Core.ReportCriteriaControl.ReportCriteriaControlSortOrder, 0 " &
             "FROM Core.ReportCriteriaControl INNER JOIN Core.ReportCriteriaGroup ON Core.ReportCriteriaControl.ReportCriteriaGroupID = Core.ReportCriteriaGroup.ReportCriteriaGroupID " &
             "WHERE Core.ReportCriteriaControl.DeletedDate > GETDATE() {0} " &
-            "UNION ALL SELECT Core.ReportCriteriaControlFilterArgument.ReportCriteriaControlFilterArgumentID, Core.ReportCriteriaControlFilterArgument.ReportCriteriaControlID, Core.ReportCriteriaControlFilterArgument.CriteriaName, 3, 0 " &
+            "UNION ALL SELECT Core.ReportCriteriaControlFilterArgument.ReportCriteriaControlFilterArgumentID, Core.ReportCriteriaControlFilterArgument.ReportCriteriaControlID, Core.ReportCriteriaControlFilterArgument.CriteriaName, 3, 0, 0 " &
             "FROM Core.ReportCriteriaControlFilterArgument INNER JOIN Core.ReportCriteriaControl ON Core.ReportCriteriaControlFilterArgument.ReportCriteriaControlID = Core.ReportCriteriaControl.ReportCriteriaControlID " &
             "INNER JOIN Core.ReportCriteriaGroup ON Core.ReportCriteriaControl.ReportCriteriaGroupID = Core.ReportCriteriaGroup.ReportCriteriaGroupID " &
             "WHERE Core.ReportCriteriaControlFilterArgument.DeletedDate > GETDATE() AND (Core.ReportCriteriaControlFilterArgument.AppUserId = @AppUserID OR @IsAdmin = 1) {0} " &

@@ -202,7 +202,7 @@ namespace DevExpress.XtraGrid.Views.Base
         {
             var row = GetRow(rowHandle);
             if (row is DataRowView drv) return drv.Row.Table.Rows.IndexOf(drv.Row);
-            var list = Source.List; return row == null || list == null ? -1 : list.IndexOf(row);
+            var list = Source.List; return row == null || list == null ? GridControl.InvalidRowHandle : list.IndexOf(row);
         }
         public int GetFocusedDataSourceRowIndex() => GetDataSourceRowIndex(FocusedRowHandle);
         public GridColumn GetVisibleColumn(int visibleIndex) { var v = VisibleColumns; return visibleIndex >= 0 && visibleIndex < v.Count ? v[visibleIndex] : null; }

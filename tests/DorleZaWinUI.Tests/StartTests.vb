@@ -9,7 +9,7 @@ Imports Xunit
 Public Class StartTests
 
     <Fact>
-    Public Sub TheMainWindowListsTheNavGroupsAndOpensOneScreenOfEach()
+    Public Sub TheMainWindowListsTheNavGroupsAndOpensOneScreenOfEachAndTheBuiltInReports()
         Dim coreApp As New CoreApplication(
             $"Data Source=127.0.0.1,1433;Initial Catalog=StartTest{Guid.NewGuid().ToString("N").Substring(0, 8)};User ID=sa;Password=sa", False)
         Assert.True(coreApp.Login("torvovia", "torvovia", False))
@@ -41,6 +41,15 @@ Public Class StartTests
                 System.Windows.Forms.Application.DoEvents()
                 Assert.True(System.Windows.Forms.Application.OpenForms.Count > before, key)
             Next
+
+            ' The report menu's built-in reports open their report forms.
+            Dim menu As New Torvovia.WinUI.ReportMenuControl
+            menu.Init(coreApp.SysArgs, New Panel)
+            For Each report In {"81E74927-8AE6-442F-B23D-7EFF7C36159D", "02253F45-0B48-4D4A-8DA5-B2D24EC7B41E", "DE87C9A1-5EE5-4875-BFCB-574085C1BF7E"}
+                menu.ShowReport(New Guid(report), Guid.Empty)
+                System.Windows.Forms.Application.DoEvents()
+            Next
+            Assert.Equal(3, System.Windows.Forms.Application.OpenForms.OfType(Of Torvovia.WinUI.ReportForm)().Count())
         End Using
         watcher.Stop()
         Assert.Empty(errors)

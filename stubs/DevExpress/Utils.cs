@@ -210,13 +210,20 @@ namespace DevExpress.Utils
     public class ImageCollectionImages : IEnumerable
     {
         readonly ImageList list;
-        internal ImageCollectionImages(ImageList list) { this.list = list; }
+        // ImageList hands out a copy of an image on every read, so the index each copy came from is kept
+        // until the images change, for Remove to find it.
+        readonly Dictionary<int, Image> handedOut;
+        internal ImageCollectionImages(ImageList list, Dictionary<int, Image> handedOut) { this.list = list; this.handedOut = handedOut; }
         public int Count => list.Images.Count;
-        public Image this[int index] => list.Images[index];
+        public Image this[int index] { get { var image = list.Images[index]; handedOut[index] = image; return image; } }
         public Image this[string key] => list.Images[key];
         public void Add(Image image) => list.Images.Add(image);
-        public void Remove(Image image) { int i = IndexOf(image); if (i >= 0) list.Images.RemoveAt(i); }
-        int IndexOf(Image image) { for (int i = 0; i < list.Images.Count; i++) if (ReferenceEquals(list.Images[i], image)) return i; return -1; }
+        public void Remove(Image image)
+        {
+            foreach (var pair in handedOut)
+                if (ReferenceEquals(pair.Value, image) && pair.Key < list.Images.Count) { list.Images.RemoveAt(pair.Key); break; }
+            handedOut.Clear();
+        }
         public void SetKeyName(int index, string name)
         {
             while (list.Images.Count <= index) list.Images.Add(new Bitmap(Math.Max(1, list.ImageSize.Width), Math.Max(1, list.ImageSize.Height)));
@@ -231,7 +238,8 @@ namespace DevExpress.Utils
         readonly ImageList list = new ImageList { ColorDepth = ColorDepth.Depth32Bit };
         public ImageCollection() { }
         public ImageCollection(IContainer container) { container?.Add(this); }
-        public ImageCollectionImages Images => new ImageCollectionImages(list);
+        readonly Dictionary<int, Image> handedOut = new Dictionary<int, Image>();
+        public ImageCollectionImages Images => new ImageCollectionImages(list, handedOut);
         Size imageSize = new Size(16, 16);
         // The backing ImageList holds at most 256 x 256; a larger size is kept here and the list's images are scaled to fit.
         public Size ImageSize { get => imageSize; set { imageSize = value; list.ImageSize = new Size(Math.Min(256, value.Width), Math.Min(256, value.Height)); } }

@@ -116,6 +116,19 @@ Partial Public Class AppUserConnection
     End Function
 #End Region
 
+#Region "Lists"
+    ''' <summary>
+    ''' The list control's rows: the user's name and the last action beside their IDs.
+    ''' </summary>
+    Public Overrides Function FetchListForGrid(ByVal filterArgs As IFilterArguments) As Object
+        Return FetchList(filterArgs, "SELECT " & TABLE_NAME & ".AppUserConnectionID, " & TABLE_NAME & ".AppUserID, u.AppUserName AS [App User], " & TABLE_NAME & ".ComputerName AS [Computer Name], " &
+            TABLE_NAME & ".AppUserConnectionActionID, a.AppUserConnectionActionName AS [Action], " & TABLE_NAME & ".LastActivity AS [Last Activity], " & TABLE_NAME & ".Information, " &
+            TABLE_NAME & ".CreatedDateTime AS [Created Date Time], " & TABLE_NAME & ".ConcurTimeStamp AS [Concur Time Stamp] FROM " & TABLE_NAME &
+            " LEFT JOIN [Core].[AppUser] u ON u.AppUserId = " & TABLE_NAME & ".AppUserID LEFT JOIN [Core].[AppUserConnectionAction] a ON a.AppUserConnectionActionID = " & TABLE_NAME & ".AppUserConnectionActionID",
+            Data.CreateWhereFromArrayList(filterArgs), " ORDER BY " & TABLE_NAME & ".LastActivity DESC", String.Empty)
+    End Function
+#End Region
+
 #Region "Data Table"
     Protected Overrides Sub mDataTableInit()
         mDataTable = New DataTable(TABLE_NAME)

@@ -159,6 +159,18 @@ Partial Public Class ObjectSecurityMap
     End Function
 #End Region
 
+#Region "Lists"
+    ''' <summary>
+    ''' The list control's rows: the group's and the security item's names beside their IDs.
+    ''' </summary>
+    Public Overrides Function FetchListForGrid(ByVal filterArgs As IFilterArguments) As Object
+        Return FetchList(filterArgs, "SELECT " & TABLE_NAME & ".ObjectSecurityMapId, " & TABLE_NAME & ".ObjectSecurityGroupId, g.ObjectSecurityGroupName AS [Security Group], " &
+            TABLE_NAME & ".ObjectSecurityId, os.ObjectSecurityName AS [Security Item], " & TABLE_NAME & ".PropertyName, " & TABLE_NAME & ".DeletedDate, " & TABLE_NAME & ".ConcurTimeStamp AS [Concur Time Stamp] FROM " & TABLE_NAME &
+            " LEFT JOIN [Core].[ObjectSecurityGroup] g ON g.ObjectSecurityGroupId = " & TABLE_NAME & ".ObjectSecurityGroupId LEFT JOIN [Core].[ObjectSecurity] os ON os.ObjectSecurityId = " & TABLE_NAME & ".ObjectSecurityId",
+            Data.CreateWhereFromArrayList(filterArgs), " ORDER BY g.ObjectSecurityGroupName, os.ObjectSecurityName", String.Empty)
+    End Function
+#End Region
+
 #Region "Data Table"
     Protected Overrides Sub mDataTableInit()
         mDataTable = New DataTable(TABLE_NAME)

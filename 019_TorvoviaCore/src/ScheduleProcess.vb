@@ -378,6 +378,17 @@ Partial Public Class ScheduleProcess
     Public Function DeleteRecordsBySubscriptionId(ByVal subscriptionId As Integer, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As IMethodResult
         Return DeleteRecordsByField("SubscriptionId", subscriptionId, broadCastEvents, ignoreWarnings)
     End Function
+    ''' <summary>
+    ''' The list control's rows: the subscription's name, the period and the selected days beside the IDs.
+    ''' </summary>
+    Public Overrides Function FetchListForGrid(ByVal filterArgs As IFilterArguments) As Object
+        Return FetchList(filterArgs, "SELECT " & TABLE_NAME & ".ScheduleProcessId, " & TABLE_NAME & ".SubscriptionId, s.SubscriptionName AS Subscription, " & TABLE_NAME & ".ScheduleTimeIntervalId, " &
+            "ti.ScheduleTimeIntervalName AS Period, " & TABLE_NAME & ".SelectedDaysOfWeek + ' ' + " & TABLE_NAME & ".SelectedWeeksOfMonth + ' ' + " & TABLE_NAME & ".SelectedDaysOfMonth + ' ' + " & TABLE_NAME & ".SelectedMonthsOfYear AS Details, " &
+            TABLE_NAME & ".ProcessEnabled AS Enabled, " & TABLE_NAME & ".StartDateTime AS Start, " & TABLE_NAME & ".NextDue AS [Next Due], " & TABLE_NAME & ".ExpiryDateTime AS Expires, " & TABLE_NAME & ".LastRun AS [Last Run], " &
+            TABLE_NAME & ".DeletedDate AS [Deleted Date], " & TABLE_NAME & ".ConcurTimeStamp AS [Concur Time Stamp] FROM " & TABLE_NAME &
+            " LEFT JOIN [Core].[Subscription] s ON s.SubscriptionId = " & TABLE_NAME & ".SubscriptionId LEFT JOIN [Core].[ScheduleTimeInterval] ti ON ti.ScheduleTimeIntervalId = " & TABLE_NAME & ".ScheduleTimeIntervalId",
+            Data.CreateWhereFromArrayList(filterArgs), " ORDER BY " & TABLE_NAME & ".NextDue", String.Empty)
+    End Function
 #End Region
 
 #Region "Data Table"

@@ -776,7 +776,7 @@ Partial Public Class SubscriptionType
         sqlGroupBy = ""
         sqlOrderBy = ""
         sqlSelect = "SELECT  [Core].[SubscriptionType].SubscriptionTypeId As [ID], [Core].[SubscriptionType].SubscriptionTypeCode AS [Code] FROM [Core].[SubscriptionType]"
-        sqlOrderBy = " ORDER BY " & "[Core].[SubscriptionType].SubscriptionTypeCode ASC"
+        sqlOrderBy = " ORDER BY ." & "[Core].[SubscriptionType].SubscriptionTypeCode ASC"
       Case Else
         Throw New SystemException("filterArgs.OptionalStringArgument not supported.")
     End Select

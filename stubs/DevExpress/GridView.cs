@@ -187,7 +187,7 @@ namespace DevExpress.XtraGrid.Views.Base
         public void PopulateColumns() { Columns.Clear(); PopulateColumnsCore(Source.GetItemProperties(null) ?? (gridControl?.DataSource is object ds ? ListBindingHelper.GetListItemProperties(ds) : null)); Bind(); }
         public void PopulateColumns(object dataSource) { PopulateColumnsCore(ListBindingHelper.GetListItemProperties(dataSource)); Bind(); }
         // ---- rows ----
-        public override int RowCount => Grid == null ? 0 : Grid.Rows.Count - (Grid.AllowUserToAddRows ? 1 : 0);
+        public override int RowCount => Grid == null ? 0 : Math.Max(0, Grid.Rows.Count - (Grid.AllowUserToAddRows ? 1 : 0));
         public override int DataRowCount => RowCount;
         public bool IsDataRow(int rowHandle) => rowHandle >= 0 && rowHandle < RowCount;
         public bool IsValidRowHandle(int rowHandle) => IsDataRow(rowHandle) || rowHandle == GridControl.NewItemRowHandle;

@@ -135,9 +135,12 @@ namespace SqlServerStandIn
         {
             for (int i = 0; i < L.Count; i++)
             {
-                if (!L[i].IsName || L[i].Kind == K.Word && Keywords.Contains(L[i].Text) && !(i + 1 < L.Count && L[i + 1].IsOp("."))) continue;
-                var parts = new List<string> { L[i].Text };
-                int j = i + 1;
+                // A name may open with its database left out: .[dbo].[T].Col
+                bool noDb = L[i].IsOp(".") && i + 2 < L.Count && L[i + 1].IsName && L[i + 2].IsOp(".")
+                            && (i == 0 || !(L[i - 1].IsName && !(L[i - 1].Kind == K.Word && Keywords.Contains(L[i - 1].Text)) || L[i - 1].Kind == K.Paren || L[i - 1].Kind == K.Raw));
+                if (!noDb && (!L[i].IsName || L[i].Kind == K.Word && Keywords.Contains(L[i].Text) && !(i + 1 < L.Count && L[i + 1].IsOp(".") && !ClauseWords.Contains(L[i].Text)))) continue;
+                var parts = noDb ? new List<string> { "", L[i + 1].Text } : new List<string> { L[i].Text };
+                int j = noDb ? i + 2 : i + 1;
                 while (j + 1 < L.Count && L[j].IsOp("."))
                 {
                     if (L[j + 1].IsName) { parts.Add(L[j + 1].Text); j += 2; }
@@ -156,12 +159,20 @@ namespace SqlServerStandIn
                 if (parts.Count == 1)
                 {
                     if (L[i].Kind == K.Word && L[i].Text.StartsWith("#")) L[i] = new Tok(K.Raw, Q(L[i].Text.ToLowerInvariant()));
+                    else if (L[i].Kind == K.Word && MariaReserved.Contains(L[i].Text)) L[i] = new Tok(K.Raw, Q(L[i].Text));
                     continue;
                 }
                 L.RemoveRange(i, j - i);
                 L.Insert(i, new Tok(K.Raw, MapName(parts)));
             }
         }
+
+        /// <summary>Keywords that a name without its database (.[dbo].[T]) may follow.</summary>
+        private static readonly HashSet<string> ClauseWords = new HashSet<string>(StringComparer.OrdinalIgnoreCase)
+        { "SELECT", "FROM", "WHERE", "AND", "OR", "NOT", "ON", "BY", "JOIN", "WHEN", "THEN", "ELSE", "SET", "IN", "AS", "IS", "DISTINCT", "ALL", "INTO", "HAVING", "EXISTS", "LIKE", "CASE", "UPDATE" };
+
+        /// <summary>Plain names in T-SQL that MariaDB reserves (e.g. a column alias Usage).</summary>
+        private static readonly HashSet<string> MariaReserved = new HashSet<string>(StringComparer.OrdinalIgnoreCase) { "USAGE", "RANGE", "INTERVAL", "RELEASE", "SIGNAL" };
 
         /// <summary>A multi-part name in MariaDB terms (see Program.cs for the mapping).</summary>
         private string MapName(List<string> p)
@@ -171,7 +182,7 @@ namespace SqlServerStandIn
             if (p.Count == 2 && known.Contains(p[0])) return Q(Db(_catalog, p[0])) + "." + q(p[1]);
             if (p.Count == 3 && p[0] != "" && known.Contains(p[0])) return Q(Db(_catalog, p[0])) + "." + q(p[1]) + "." + q(p[2]);
             if (p.Count == 3) return Q(Db(p[0] == "" ? _catalog : p[0], p[1])) + "." + q(p[2]);
-            if (p.Count == 4 && p[0] != "") return Q(Db(p[0], p[1])) + "." + q(p[2]) + "." + q(p[3]);
+            if (p.Count == 4) return Q(Db(p[0] == "" ? _catalog : p[0], p[1])) + "." + q(p[2]) + "." + q(p[3]);
             if (p.Count > 3) throw new SqlError(117, "The name '" + string.Join(".", p) + "' contains more than the maximum number of prefixes.");
             return string.Join(".", p.Select(q));
         }
@@ -217,7 +228,7 @@ namespace SqlServerStandIn
             string objects = "SELECT " + tblName + " AS name, " + oid + " AS object_id, " + oid + " AS id, CAST(CRC32(TABLE_SCHEMA) & 2147483647 AS SIGNED) AS schema_id, "
                 + "IF(TABLE_TYPE='VIEW','V','U') AS type, IF(TABLE_TYPE='VIEW','V','U') AS xtype, IF(TABLE_TYPE='VIEW','VIEW','USER_TABLE') AS type_desc, "
                 + "CREATE_TIME AS create_date, IFNULL(UPDATE_TIME, CREATE_TIME) AS modify_date FROM information_schema.TABLES WHERE " + inCat;
-            string databases = "SELECT name, database_id, database_id AS dbid, CAST(NULL AS DATETIME) AS create_date FROM (SELECT 'master' AS name, 1 AS database_id UNION ALL SELECT 'tempdb', 2 "
+            string databases = "SELECT name, database_id, database_id AS dbid, 0 AS state, CAST(NULL AS DATETIME) AS create_date FROM (SELECT 'master' AS name, 1 AS database_id UNION ALL SELECT 'tempdb', 2 "
                 + "UNION ALL SELECT 'model', 3 UNION ALL SELECT 'msdb', 4 UNION ALL SELECT c, 4 + ROW_NUMBER() OVER (ORDER BY c) FROM (SELECT IF(SCHEMA_COMMENT<>'', SCHEMA_COMMENT, "
                 + "SUBSTRING_INDEX(SCHEMA_NAME,'$',1)) AS c FROM information_schema.SCHEMATA WHERE SCHEMA_NAME LIKE '%$dbo' AND SCHEMA_NAME NOT IN ('master$dbo','tempdb$dbo','model$dbo','msdb$dbo')) d) x";
             switch (schema + "." + name)
@@ -245,6 +256,7 @@ namespace SqlServerStandIn
                     return "SELECT " + oid + " AS object_id, " + oid + " AS id, COLUMN_NAME AS name, ORDINAL_POSITION AS column_id, ORDINAL_POSITION AS colid, IF(IS_NULLABLE='YES',1,0) AS is_nullable, "
                         + "IF(EXTRA LIKE '%auto_increment%',1,0) AS is_identity FROM information_schema.COLUMNS WHERE " + inCat;
                 case "sys.databases": case "dbo.sysdatabases": case "sys.sysdatabases": return databases;
+                case "sys.sysindexes": return "SELECT " + oid + " AS id, 1 AS indid, TABLE_ROWS AS `rows` FROM information_schema.TABLES WHERE " + inCat + " AND TABLE_TYPE='BASE TABLE'";
             }
             throw new SqlError(208, "Invalid object name '" + string.Join(".", parts) + "' (a catalog view the SQL Server stand-in does not provide).");
         }
@@ -385,8 +397,12 @@ namespace SqlServerStandIn
                 case "OBJECT_ID":
                     {
                         var n = args.Count > 0 ? Tr(args[0]) : "";
-                        if (args.Count == 0 || args[0].Count != 1 || !(args[0][0].Kind == K.Str || args[0][0].Kind == K.Var && VarTok(args[0][0].Text).Kind == K.Str))
-                            throw new SqlError(8116, "OBJECT_ID of something other than a constant name is not supported by the SQL Server stand-in.");
+                        if (args.Count == 0) throw new SqlError(174, "The object_id function requires 1 to 2 arguments.");
+                        if (args[0].Count != 1 || !(args[0][0].Kind == K.Str || args[0][0].Kind == K.Var && VarTok(args[0][0].Text).Kind == K.Str))
+                        {   // a name held in a column: the same id that ObjectIdSql gives, made from the name itself
+                            string x = "REPLACE(REPLACE(" + n + ",'[',''),']','')";
+                            return "CAST(CRC32(LOWER(CONCAT(" + Lit(_catalog) + ",'$',IF(LOCATE('.'," + x + ")>0,SUBSTRING_INDEX(SUBSTRING_INDEX(" + x + ",'.',-2),'.',1),'dbo'),'.',SUBSTRING_INDEX(" + x + ",'.',-1)))) & 2147483647 AS SIGNED)";
+                        }
                         string s = args[0][0].Kind == K.Str ? args[0][0].Text : VarTok(args[0][0].Text).Text;
                         string type = args.Count > 1 && args[1].Count == 1 && args[1][0].Kind == K.Str ? args[1][0].Text : null;
                         return ObjectIdSql(s, type);

@@ -35,7 +35,7 @@ Public Class StartTests
                 Assert.Contains(caption, groups)
             Next
 
-            For Each key In {"ErrorLogs", "FTPAccesss", "Subscriptions", "ObjectSecurityGroups", "AppLogs", "AppUsers"}
+            For Each key In {"ErrorLogs", "FTPAccesss", "Subscriptions", "ScheduleProcesses", "ObjectSecurityGroups", "ObjectSecurityMaps", "PurgeTableList", "AppLogs", "AppUsers", "AppUserConnections"}
                 Dim before As Integer = System.Windows.Forms.Application.OpenForms.Count
                 Assert.True(winApp.ShowByNavControlItemTag(key), key)
                 System.Windows.Forms.Application.DoEvents()

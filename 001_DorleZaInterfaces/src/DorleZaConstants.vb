@@ -116,6 +116,12 @@ Public Class DorleZaConstants
         WriteOff = 6
         WrittenOff = 6
     End Enum
+
+    ''' <summary>PackStatusIndex under the names that some callers use.</summary>
+    Public Enum PackStatusType
+        InStore = PackStatusIndex.InStore
+        Packed = PackStatusIndex.Packed
+    End Enum
 #End Region
 
 #Region "PackrunCreationFrequencyIndex"
@@ -139,6 +145,13 @@ Public Class DorleZaConstants
         ReadyToTip = 19
         Unlabelled = 20
         XFacilityDespatchError = 21
+    End Enum
+
+    ''' <summary>PalletStatusIndex under the names that some callers use.</summary>
+    Public Enum PalletStatusType
+        InStore = PalletStatusIndex.InStore
+        Packed = PalletStatusIndex.Packed
+        PartDispatch = PalletStatusIndex.PartDispatch
     End Enum
 #End Region
 
@@ -534,6 +547,46 @@ Public Class DorleZaConstants
         WriteOffMixedPackaging = 408
         WriteOffPack = 406
         WriteOffPackaging = 409
+        ' Values not given by any caller; numbered on from 410.
+        AdjustToBatch = 410
+        AdjustToFromContract = 411
+        AdjustToInwards = 412
+        AdjustToPricing = 413
+        AutoPalletTransferDespatch = 414
+        ChangeDespatchStatus = 415
+        CreditAdjustment = 416
+        CreditAdjustmentReversed = 417
+        CreditReceived = 418
+        CreditReceivedReversed = 419
+        Deselect = 420
+        DespatchChanged = 421
+        DespatchReversed = 422
+        DespatchVoucher = 423
+        DirectToStock = 424
+        DirectToStockReversed = 425
+        FromFilling = 426
+        FromFillingReversed = 427
+        FromPurchases = 428
+        FromWashing = 429
+        FromWashingReversed = 430
+        PackagingAdjusted = 431
+        PalletsRework = 432
+        Pick = 433
+        PickDiscarded = 434
+        PickReversed = 435
+        ReworkRemoveFromPackrun = 436
+        ReworkRemoveFromPackrunDiscarded = 437
+        ReworkRemoveFromPackrunLeftInField = 438
+        ReworkRunPackCreatedNegative = 439
+        ReworkRunPackCreatedPositive = 440
+        Tip1to1Adjustment = 441
+        TippedOut = 442
+        ToWashing = 443
+        ToWashingReversed = 444
+        TransPack1to1 = 445
+        ReturnToSupplier = 446
+        ReceiptPallet = 447
+        NotUsed = 448
     End Enum
 #End Region
 

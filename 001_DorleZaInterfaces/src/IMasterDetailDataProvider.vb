@@ -19,3 +19,11 @@ Public Interface IMasterDetailDataProvider
     Function GetSummaryFields() As IEnumerable(Of Tuple(Of String, Integer, String))
 
 End Interface
+
+''' <summary>
+''' How a column of GetSummaryFields is summed up (the Integer of each tuple); values not given by any caller.
+''' </summary>
+Public Enum ColumnSummaryMethod
+    Sum = 1
+    CountUnique = 2
+End Enum

@@ -34,7 +34,7 @@ Public Interface IDalvaVanProvider
     ''' if OK, then save the parent record first which will populate the child’s reference
     ''' Id.
     ''' </remarks>
-    Function SaveRecordData(ByRef dataObject As IDataObject, ByRef errMsg As String) As Boolean
+    Function SaveRecordData(ByRef dataObject As IDataObject, ByRef ErrorMessage As String) As Boolean
 
     ''' <summary>
     ''' Every layer in the concrete provider typically uses the arguments coming in
@@ -50,7 +50,7 @@ Public Interface IDalvaVanProvider
     ''' so every call must pass it. Object() and checkedValues() As Object declare the same
     ''' array type.
     ''' </summary>
-    Function SaveCheckedListData(ByVal dataObject As IDataObject, ByVal parentObjectTypeName As String, ByVal parentId As Object, ByVal checkedValues() As Object, ByVal uncheckedValues() As Object, ByVal OptionalArgument As Object, ByRef errMsg As String) As Boolean
+    Function SaveCheckedListData(ByVal dataObject As IDataObject, ByVal parentObjectTypeName As String, ByVal parentId As Object, ByVal checkedValues() As Object, ByVal uncheckedValues() As Object, ByVal OptionalArgument As Object, ByRef ErrorMessage As String) As Boolean
 
     '----------------------------------------------------------------------------------------
     ' Purpose: Returns True if OK to delete the record. The warnMsg will contain the text

@@ -74,6 +74,7 @@ Public Interface IFilterArguments
   Function GetCustomFilterValue(Of T)(ByVal parameterName As String, ByVal ifNull As T) As T
   Sub SetCustomFilter(ByVal parameterName As String, ByVal value As Object)
   Sub SetCustomFilter(ByVal parameterName As String, ByVal value As Object, ByVal description As String)
+  Sub AddParameter(ByVal tableName As String, ByVal fieldName As String, ByVal dataType As DbType, ByVal value As Object, ByVal arithOperator As String)
 
   Function HasDynamicParameter(ByVal fieldName As String) As Boolean
   Function HasDynamicParameter(ByVal tableName As String, ByVal fieldName As String) As Boolean

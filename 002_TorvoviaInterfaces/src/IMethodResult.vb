@@ -482,6 +482,7 @@ Public Interface IMethodResult
     DeleteNotAllowed = DeleteFailed
     DeleteRecordError = DeleteFailed
     DeleteRestricted = DeleteFailed
+    DeleteRecordUnsuccessful = DeleteFailed
     FailDeleteNotAllowed = DeleteFailed
     FKConstraint = DeleteFailed
     RecordCannotBeDeleted = DeleteFailed
@@ -702,6 +703,7 @@ Public Interface IMethodResult
     SaveFailure = Failed
     SaveRecordError = Failed
     SaveRecordFailed = Failed
+    SaveRecordUnsuccessful = Failed
     SaveUnsuccessful = Failed
     SavingError = Failed
     SerializationError = Failed
@@ -840,6 +842,7 @@ Public Interface IMethodResult
 
   Sub ThrowIfError()
   Sub ThrowIfError(ByVal messageFormat As String, ByVal ParamArray args() As String)
+  Function WithFormat(ByVal messageFormat As String, ByVal ParamArray args() As Object) As IMethodResult
 
   Function ToValidationString(Optional delim As String = vbNewLine) As String
 

@@ -31,6 +31,7 @@ Public Class AttributeType : Inherits Torvovia.Core.BaseBusinessClass
 #Region " Class Constants "
 
     Private Const ConcurrencyErrorMessage As String = "This record has been modified by another user."
+    Private Const ConcurTimeStampFieldName As String = FieldNames.ConcurTimeStamp
     Private Const LIST_SQL As String = "SELECT AttributeTypeId, AttributeType As [Attribute Type] FROM [dbo].[AttributeType]"
     Private Const LIST_SQL_ORDER_BY As String = " ORDER BY AttributeType"
 

@@ -105,11 +105,11 @@ Public Class BaseProductOrderLineAllocator
         ' a transfer order blocks creation. Otherwise strict allocation blocks creation unless
         ' the registry override applies and the order is a transfer.
         If _order.Facility.SpecifyTransferValidation Then
-            If _order.Facility.StrictTransferValidation AndAlso _order.OrderTypeId = OrderType.TypeEnum.Transfer Then Return
+            If _order.Facility.StrictTransferValidation AndAlso _order.OrderTypeId = OrderType.OrderTypeIndex.Transfer Then Return
         Else
             If _Options.StrictValidation Then
                 If Not (Registry.AppReg(_sysArgs).OverrideStrictDespatchModeForTransfers AndAlso _
-                        _order.OrderTypeId = OrderType.TypeEnum.Transfer) Then Return
+                        _order.OrderTypeId = OrderType.OrderTypeIndex.Transfer) Then Return
             End If
         End If
         ' A line is created only when no line is registered for this product and facility. It
@@ -170,13 +170,13 @@ Public Class BaseProductOrderLineAllocator
     ''' </summary>
     Private Sub AssignUnits(key As OrderAllocationKey, ByRef units As Integer, ByRef weight As Decimal)
         For Each orderLine As IAllocationOrderLine In Allocator.PossibleOrderLines(key)
-            Dim remainingUnits As Decimal = If(orderLine.OrderUnitTypeId = OrderUnitType.UnitType.Weight, weight, units)
+            Dim remainingUnits As Decimal = If(orderLine.OrderUnitTypeId = OrderUnitType.OrderUnitTypeIndex.Kg, weight, units)
             Dim orderLineId As Integer = CInt(orderLine.ID)
 
             If Not _Options.StrictValidation OrElse Allocator.RemainingQuantitiy(orderLineId) > 0 Then
                 Dim allocatedUnits As Decimal = Allocator.AllocateUnits(key, orderLineId, remainingUnits, False)
                 Select Case orderLine.OrderUnitTypeId
-                    Case OrderUnitType.UnitType.Weight
+                    Case OrderUnitType.OrderUnitTypeIndex.Kg
                         weight -= allocatedUnits
                     Case Else
                         ' Convert.ToInt32 rounds to the nearest whole number, with halves
@@ -200,7 +200,7 @@ Public Class BaseProductOrderLineAllocator
         If line Is Nothing Then Throw New ApplicationException("No matching order lines")
 
         ' Weight is rounded to a whole number here: 12.5 becomes 12 and 12.6 becomes 13.
-        Dim availableUnits As Integer = Convert.ToInt32(If(line.OrderUnitTypeId = OrderUnitType.UnitType.Weight, weight, units))
+        Dim availableUnits As Integer = Convert.ToInt32(If(line.OrderUnitTypeId = OrderUnitType.OrderUnitTypeIndex.Kg, weight, units))
         Allocator.AllocateUnits(key, CInt(line.ID), availableUnits, True)
     End Sub
 
@@ -210,10 +210,10 @@ Public Class BaseProductOrderLineAllocator
     ''' </summary>
     Protected Sub UnassignUnits(key As OrderAllocationKey, ByRef units As Integer, ByRef weight As Decimal)
         For Each allocatedLine As IAllocationOrderLine In Allocator.AllocatedOrderLines(key)
-            Dim remainingUnits As Decimal = If(allocatedLine.OrderUnitTypeId = OrderUnitType.UnitType.Weight, weight, units)
+            Dim remainingUnits As Decimal = If(allocatedLine.OrderUnitTypeId = OrderUnitType.OrderUnitTypeIndex.Kg, weight, units)
             Dim deallocatedUnits As Decimal = Allocator.UnallocateUnits(key, CInt(allocatedLine.ID), remainingUnits)
             Select Case allocatedLine.OrderUnitTypeId
-                Case OrderUnitType.UnitType.Weight
+                Case OrderUnitType.OrderUnitTypeIndex.Kg
                     weight -= deallocatedUnits
                 Case Else
                     units = Convert.ToInt32(units - deallocatedUnits)

@@ -1911,7 +1911,7 @@ Public Class Batch
                                        harvestDate As Date,
                                        packerId As Integer,
                                        ByRef batchId As Integer,
-                                       trans As Common.DbTransaction) As IMethodResult
+                                       Optional trans As Common.DbTransaction = Nothing) As IMethodResult
 
         Dim conn As Common.DbConnection = Nothing
         ' This method commits, rolls back and closes only what it opened itself. With a

@@ -21,6 +21,8 @@ Public Class BatchCreationRule
         Undefined
         BatchPerHarvestDate
         BatchPerPlanting
+        FarmBatchCreationRule = BatchPerHarvestDate
+        DailyBatchCreationRule = BatchPerPlanting
     End Enum
 
     ''' <summary>

@@ -216,7 +216,7 @@ Public Class BatchMarket
 
         ' An empty marketIds leaves the batch with no links and still returns Successful. Every
         ' id, duplicates included, goes through its own AddNew and SaveRecord.
-        For Each mId In marketIds
+        For Each mId As Integer In marketIds
             AddNew()
             Me.BatchId = newBatchId
             Me.MarketId = mId

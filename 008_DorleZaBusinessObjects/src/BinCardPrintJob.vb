@@ -596,9 +596,9 @@ Public Class BinCardPrintJob
         Dim ret As IMethodResult = New MethodResult
         Dim actionType As IObjectEvents.zalbeRexAction
         If mbIsNew Then
-            actionType = Nouns.CREATE
+            actionType = IObjectEvents.zalbeRexAction.Create
         Else
-            actionType = Nouns.UPDATE
+            actionType = IObjectEvents.zalbeRexAction.Update
         End If
 
         Select Case mSysArgs.ClientType
@@ -954,7 +954,7 @@ Public Class BinCardPrintJob
             Case ISystemArguments.ClientTypeIndex.Mobile, ISystemArguments.ClientTypeIndex.WebApi
                 Dim mResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(Nouns.DELETE, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
                     mResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     mResult.Result = IMethodResult.MethodResultStatus.Exception
@@ -999,7 +999,7 @@ Public Class BinCardPrintJob
                     'establish audit data structure here
                     Me.DeleteRecordAudit()
 
-                    If broadCastEvents Then Broadcast(Nouns.DELETE, value)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     ret = New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
                 Catch ex As Exception

@@ -162,6 +162,14 @@ Public Class BulkTransactionManager
 
     End Function
 
+    ''' <summary>
+    ''' A property value as a filter value: an enum as its number, Nothing and DBNull both as DBNull.
+    ''' </summary>
+    Private Shared Function CastAndCheckNulls(ByVal value As Object) As Object
+        If value Is Nothing OrElse IsDBNull(value) Then Return DBNull.Value
+        If TypeOf value Is [Enum] Then Return Convert.ToInt32(value)
+        Return value
+    End Function
     Private Function CreateFilterArgs(ByVal baseBusinessClasses As IEnumerable(Of IBulkTransactionClass), ByVal representativeClass As IBulkTransactionClass, ByVal uniqueFields As Dictionary(Of String, System.Data.DbType)) As FilterArguments
         Dim filterArgs = New FilterArguments
         For Each uniqueField In uniqueFields

@@ -1014,7 +1014,7 @@ Imports Torvovia.Interfaces
     End Sub
 
     ''' <summary>
-    ''' OpenRecordSelect resolves through the FieldNames import and selects the same five columns
+    ''' FieldNames.OpenRecordSelect selects the same five columns
     ''' that mDataTableInit defines, so OpenRecordByDataRow receives every field.
     ''' </summary>
     Public Function ListByFilterArguments(ByVal filterArgs As IFilterArguments) As List(Of CharacteristicParent)
@@ -1023,7 +1023,7 @@ Imports Torvovia.Interfaces
         Dim datItemO As CharacteristicParent
 
         Dim myList As New List(Of CharacteristicParent)
-        Dim strSQL As String = OpenRecordSelect
+        Dim strSQL As String = FieldNames.OpenRecordSelect
         Dim strWhereClause As String = String.Empty
 
         Using dbc As System.Data.Common.DbCommand = Data.CreateCommand(
@@ -1059,7 +1059,7 @@ Imports Torvovia.Interfaces
         Dim datItemO As CharacteristicParent
 
         Dim myList As New List(Of CharacteristicParent)
-        Dim strSQL As String = OpenRecordSelect
+        Dim strSQL As String = FieldNames.OpenRecordSelect
         Dim strWhereClause As String = String.Empty
 
         Using dbc As System.Data.Common.DbCommand = Data.CreateCommand(Me.mDb, Me.mDbTransaction, filterArgs, strSQL, strWhereClause)
@@ -1313,7 +1313,7 @@ Imports Torvovia.Interfaces
         Dim datItemO As CharacteristicParent
 
         Dim myList As New List(Of CharacteristicParent)
-        Dim strSQL As String = OpenRecordSelect
+        Dim strSQL As String = FieldNames.OpenRecordSelect
         Dim strWhereClause As String = String.Empty
 
         Using dbc As System.Data.Common.DbCommand = Data.CreateCommand(Me.mDb, Me.mDbTransaction, filterArgs, strSQL, strWhereClause)
@@ -1434,7 +1434,7 @@ Imports Torvovia.Interfaces
     End Sub
 
     Public Overrides Function GetOpenRecordSelect() As String
-        Return OpenRecordSelect
+        Return FieldNames.OpenRecordSelect
     End Function
 
     ''' <summary>
@@ -1686,6 +1686,10 @@ CharacteristicParentId = @CharacteristicParentId"
         Debit = 8
         MasterPurchaseOrder = 9
         PaymentPool = 10
+        CreditNote = Credit
+        DebitNote = Debit
+        CashOnDelorvery = 11 ' value not given by any caller
+        SellLine = MasterPurchaseOrder
     End Enum
 
 End Class

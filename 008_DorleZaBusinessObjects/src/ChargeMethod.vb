@@ -124,6 +124,21 @@ Public Class ChargeMethod
         PercentageOfFob = 48
     End Enum
 
+    ''' <summary>
+    ''' The charge methods as the service invoice lines name them, valued as their ChargeMethodIndex rows.
+    ''' </summary>
+    Enum ChargeMethodTypeIndex
+        PerKg = ChargeMethodIndex.PerKgPacked
+        PerPack = ChargeMethodIndex.PerPackPacked
+        PercentagePoorQuality = ChargeMethodIndex.PoorQuality
+        SmallPackrunCharge = ChargeMethodIndex.SmallPackrun
+        PalletSpace = ChargeMethodIndex.PerPalletSpace
+        PalletWarehouse = ChargeMethodIndex.PerPallet
+        FixedValue = ChargeMethodIndex.FlatCharge
+        ManualEntered = 49 ' value not given by any caller
+        DespatchFreight = 50 ' value not given by any caller
+    End Enum
+
 
     ''' <summary>
     ''' Each of these properties builds a new list on every call. Callers such as

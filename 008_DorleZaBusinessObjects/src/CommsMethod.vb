@@ -1441,6 +1441,8 @@ Public Class CommsMethod
     Standard
     EvdaNia
     DraraVio
+    StarNet = 4 ' value not given by any caller
+    TCPIPNetwork = 5 ' value not given by any caller
 
   End Enum
 

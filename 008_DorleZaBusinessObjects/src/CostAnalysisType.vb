@@ -30,6 +30,7 @@ Public Class CostAnalysisType
         Undefined = 0
         Standard = -1
         FreeOnBoard = 1
+        ProductCost = 2 ' value not given by any caller
     End Enum
 
 #Region " Class FilterArguments "

@@ -244,6 +244,7 @@ Public Class CostType
     Public SkipDbUniquesness As Boolean
 
     Private Const ConcurrencyErrorMessage As String = "This record has been modified by another user."
+    Private Const OPERATOR_TOP As String = "" ' value not given by any caller: the pick list takes every row
 
     ''' <summary>
     ''' The grid list shows accounting details, not the cost type code, and is ordered by
@@ -1725,7 +1726,7 @@ Public Class CostType
 
     Public Overrides Property RecordData() As System.Collections.Generic.Dictionary(Of Object, Object)
         Get
-            Return Torvovia.Core.Data.DataRowToRecordData(mDataRow())
+            Return Torvovia.Core.Data.DataRowToRecordData(mDataRow)
         End Get
         Set(value As System.Collections.Generic.Dictionary(Of Object, Object))
             If mDataRow Is Nothing Then NewData()

@@ -26,6 +26,7 @@ Public Class CreditHandlingUnitSummary
   Private _handlingUnit As HandlingUnit
   Public SkipDbUniquesness As Boolean
   Private Const ConcurrencyErrorMessage = "This record has been modified by another user."
+  Private Const ConcurTimeStampFieldName As String = FieldNames.ConcurTimeStamp
   ''' <summary>
   ''' The raw CreditNoteId is shown under the Credit Note heading, whereas the combo list shows
   ''' CreditRef.

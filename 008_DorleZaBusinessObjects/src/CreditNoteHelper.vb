@@ -31,7 +31,7 @@ Public Class CreditNoteHelper
                     [Order].OrderNumber
                 "
             Dim filterArgs As New CreditNote.FilterArguments With {
-                .CreditNoteIds = creditNoteIds.ToList(),
+                .Ids = creditNoteIds.ToList(),
                 .OrderIds = orderIds.ToList()
             }
             Using command = CreateCommand(sysArgs.Db, Nothing, filterArgs, sqlSelect, CreateWhereFromArrayList(filterArgs), String.Empty, sqlGroupBy)
@@ -68,15 +68,15 @@ Public Class CreditNoteHelper
                 ' An unit type not listed here leaves total at 0, and the row is still added with
                 ' Quantity 0.
                 Select Case groupOfCredits.First.NzInt("OrderUnitTypeID")
-                    Case OrderUnitTypeId.CreditingCartons
+                    Case OrderUnitType.OrderUnitTypeIndex.Count
                         total = groupOfCredits.Sum(Function(dr) dr.NzDec("CountOfFruit"))
-                    Case OrderUnitTypeId.CreditingPallets
+                    Case OrderUnitType.OrderUnitTypeIndex.Pack, OrderUnitType.OrderUnitTypeIndex.Pallet
                         If countUnitsAtPalletLevel Then
                             total = groupOfCredits.Sum(Function(dr) dr.NzDec("PalletQuantity"))
                         Else
                             total = groupOfCredits.Sum(Function(dr) dr.NzDec("PackQuantity"))
                         End If
-                    Case OrderUnitTypeId.CreditingWeight
+                    Case OrderUnitType.OrderUnitTypeIndex.Kg
                         total = groupOfCredits.Sum(Function(dr) dr.NzDec("PackWeight"))
                 End Select
                 ' Credits go on the invoice as negative quantities, e.g. rows of 4 and 6 cartons

@@ -1031,10 +1031,10 @@ Public Class [CustomFileFormatMapping]
 			errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, String.Format("Column Name must be specified.")))
 		End If
 		' Reading CustomFileFormat can hit the database and can throw ApplicationException if the
-		' parent cannot be opened. Fixed-width formats check position, export field, format type
-		' and sort index. Delimited formats check only the import field name. Other format types
+		' parent cannot be opened. Export formats check position, export field, format type
+		' and sort index. Import formats check only the import field name. Other format types
 		' get only the two general checks above.
-		If Me.CustomFileFormat.CustomFileFormatTypeId = CustomFileFormatType.FixedWidth Then
+		If Me.CustomFileFormat.CustomFileFormatTypeId = CustomFileFormatType.CustomFileFormatTypeIndex.Export Then
 			If Me.ColumnPosition = Nothing Then
 				errors.Add(New ValidateRecordResult(FieldNames.ColumnPosition, String.Format("Column Position must be specified.")))
 			End If
@@ -1044,14 +1044,14 @@ Public Class [CustomFileFormatMapping]
 			' An export field Id below zero stands for the 'Not Applicable field' and requires the
 			' Free Text format type. The column default is -1, so a new record whose export field
 			' was never chosen falls under this rule.
-			If Me.CustomFileFormatMappingExportFieldId < 0 AndAlso Me.CustomFileFormatMappingFormatTypeId <> CustomFileFormatMappingFormatType.FreeText Then
+			If Me.CustomFileFormatMappingExportFieldId < 0 AndAlso Me.CustomFileFormatMappingFormatTypeId <> CustomFileFormatMappingFormatType.CustomFileFormatMappingFormatTypeIndex.FreeText Then
 				errors.Add(New ValidateRecordResult(FieldNames.CustomFileFormatMappingExportFieldId, String.Format("When using the 'Not Applicable field', the format type must be set to 'Free Text'")))
 			End If
 			' Zero is allowed; only negative sort priorities are rejected.
 			If Me.SortIndex < 0 Then
 				errors.Add(New ValidateRecordResult(FieldNames.ColumnPosition, String.Format("Sort Priority must be zero or greater.")))
 			End If
-		ElseIf Me.CustomFileFormat.CustomFileFormatTypeId = CustomFileFormatType.Delimited Then
+		ElseIf Me.CustomFileFormat.CustomFileFormatTypeId = CustomFileFormatType.CustomFileFormatTypeIndex.Import Then
 			If Me.ImportFieldName.Length = Nothing Then
 				errors.Add(New ValidateRecordResult(FieldNames.ImportFieldName, String.Format("Field Name must be specified.")))
 			End If

@@ -50,6 +50,7 @@ Public Class CustomFileFormatMappingSortType : Inherits BaseBusinessClass
     Public Const TABLE_NAME As String = "[dbo].[CustomFileFormatMappingSortType]"
     Public SkipDbUniquesness As Boolean
     Private Const ConcurrencyErrorMessage As String = "This record has been modified by another user."
+    Private Const ConcurTimeStampFieldName As String = "ConcurTimeStamp"
     ''' <summary>
     ''' The description column comes back under the alias [Custom File Format Mapping Sort Type
     ''' Description], so ListAsDataTable callers must read that alias. ORDER BY is kept

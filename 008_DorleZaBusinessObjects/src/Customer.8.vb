@@ -72,7 +72,7 @@ Partial Public Class Customer
 
     Protected Overrides Sub NewCommon(ByVal sysArgs As ISystemArguments, ByVal transaction As DbTransaction)
         MyBase.NewCommon(sysArgs, transaction)
-        ClassNameAsWords = ClassNameToText()
+        ClassNameAsWords = ClassNameToText
         ' Turns on the deleted-date handling that RecordData and the DeletedDate filters depend
         ' on.
         UsesDeletedDate = True
@@ -382,7 +382,7 @@ Partial Public Class Customer
 
     Public ReadOnly Property DisplayClassName() As String Implements ICharacteristicType.DisplayClassName
         Get
-            Return ClassNameToText()
+            Return ClassNameToText
         End Get
     End Property
 

@@ -1502,16 +1502,16 @@ Public Class CustomerFile
 
                 ' If the type filter does not include Customer, the customer expression is dropped
                 ' and only the ordinary WHERE applies.
-                If Not lFileTypeIds.Contains(FileObjectTypeIndex.Customer) Then
+                If Not lFileTypeIds.Contains(FileObjectType.FileObjectTypeIndex.Customer) Then
                     sFromExpr = ""
                 ElseIf (lFileTypeIds.Count = 1) Then
-                    If lFileTypeIds.Contains(FileObjectTypeIndex.Customer) Then
+                    If lFileTypeIds.Contains(FileObjectType.FileObjectTypeIndex.Customer) Then
 
-                        lFileTypeIds.Add(FileObjectTypeIndex.CustomerOrder)
+                        lFileTypeIds.Add(FileObjectType.FileObjectTypeIndex.CustomerOrder)
 
                     Else
 
-                        lFileTypeIds.Add(FileObjectTypeIndex.Customer)
+                        lFileTypeIds.Add(FileObjectType.FileObjectTypeIndex.Customer)
 
                     End If
 

@@ -969,10 +969,10 @@ Public Class CustomerPlanLineIso
                 sOrderBy = ""
                 ' The LEFT OUTER JOIN keeps ISO rows whose plan line is missing; their display
                 ' text is then NULL.
-                sSelect = "SELECT  [dbo].[CustomerPlanLineISO].CustomerPlanLineISOId As [ID], [dbo].[CustomerPlanLine]." + Senitize.FieldName(CustomerPlanLine.FieldNames.Name) + " AS [Customer Plan Line] " +
+                sSelect = "SELECT  [dbo].[CustomerPlanLineISO].CustomerPlanLineISOId As [ID], [dbo].[CustomerPlanLine]." + CustomerPlanLine.DISPLAY_FIELDNAME + " AS [Customer Plan Line] " +
                           "FROM [dbo].[CustomerPlanLineISO] " +
                           " LEFT OUTER JOIN [dbo].[CustomerPlanLine] ON [dbo].[CustomerPlanLineISO].CustomerPlanLineId = [dbo].[CustomerPlanLine].CustomerPlanLineId"
-                sOrderBy = " ORDER BY dbo.CustomerPlanLine." + Senitize.FieldName(CustomerPlanLine.FieldNames.Name) + " ASC"
+                sOrderBy = " ORDER BY dbo.CustomerPlanLine." + CustomerPlanLine.DISPLAY_FIELDNAME + " ASC"
             Case Else
                 Throw New System.SystemException("filterArgs.OptionalStringArgument not supported.")
         End Select

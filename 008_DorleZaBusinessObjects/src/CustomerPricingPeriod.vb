@@ -1110,7 +1110,7 @@ Public Class CustomerPricingPeriod
         Dim datTable As DataTable
         Dim strSelect As String = "SELECT  CustomerPricingPeriodId, StartDate, EndDate, DeletedDate, CreatedDateTime, ConcurTimeStamp, PricingPeriodTypeId, Comment, PricingPriority FROM [dbo].[CustomerPricingPeriod]"
         Dim strWhere As String = ""
-        Using myDbCommand As DbCommand = mSysArgs.CreateCommand(mDb, Me.mDbTransaction, filterArgs, strSelect, strWhere)
+        Using myDbCommand As DbCommand = Torvovia.Core.Data.CreateCommand(mDb, Me.mDbTransaction, filterArgs, strSelect, strWhere, "", "")
             datTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
         End Using
         Dim pricingPeriods As New List(Of CustomerPricingPeriod)
@@ -1152,7 +1152,7 @@ Public Class CustomerPricingPeriod
 
         Dim strWhere As String = Data.CreateWhereFromArrayList(filterArgs)
         Dim datTable As DataTable
-        Using myDbCommand As DbCommand = mSysArgs.CreateCommand(mDb, Me.mDbTransaction, filterArgs, strSelect, strWhere, strSelectOrderBy, strOptionalWhere)
+        Using myDbCommand As DbCommand = Torvovia.Core.Data.CreateCommand(mDb, Me.mDbTransaction, filterArgs, strSelect, strWhere, strSelectOrderBy, strOptionalWhere)
             datTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
         End Using
         Return datTable
@@ -1228,7 +1228,7 @@ Public Class CustomerPricingPeriod
         Dim datTable As DataTable
         Dim strSelect As String = "SELECT  CustomerPricingPeriodId, StartDate, EndDate, DeletedDate, CreatedDateTime, ConcurTimeStamp, PricingPeriodTypeId, Comment, PricingPriority FROM [dbo].[CustomerPricingPeriod]"
         Dim strWhere As String = ""
-        Using myDbCommand As DbCommand = mSysArgs.CreateCommand(mDb, Me.mDbTransaction, filterArgs, strSelect, strWhere)
+        Using myDbCommand As DbCommand = Torvovia.Core.Data.CreateCommand(mDb, Me.mDbTransaction, filterArgs, strSelect, strWhere, "", "")
             datTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
         End Using
         Dim pricingPeriods As New List(Of CustomerPricingPeriod)

@@ -108,7 +108,7 @@ Public Class DALVATROPackLabelDefinition
     ''' unsupported printer type throws after the data is filled, and the label is then not queued.
     ''' </summary>
     Public Shared Function FillLabelData(ByVal labelTemplate As FixedLabelTemplate, ByVal args As PackingRequestArgs) As IMethodResult
-        Dim palletLabel As New DalvatroLabel(labelTemplate.ID)
+        Dim palletLabel As New LabelData(labelTemplate.ID)
         Dim labelData As Dictionary(Of String, String) = palletLabel.LabelData
         Dim labelTemplateName As String = String.Empty
         Dim packBarcode As String = String.Empty
@@ -215,7 +215,7 @@ Public Class DALVATROPackLabelDefinition
             .Add(Tags.VARIETYDESCRIPTION, args.Cache.VarietyDescription)
             .Add(Tags.PACKTYPE, args.Cache.HandlingUnitCode)
             .Add(Tags.DROP, args.Cache.PrintingStationAreaName)
-            .Add(Tags.NETWEIGHT, TrimTrialingZeros(args.Cache.NetPackWeight))
+            .Add(Tags.NETWEIGHT, Util.TrimTrialingZeros(args.Cache.NetPackWeight))
 
             Dim dtPrinted As DateTime = Now()
             ' 12-hour time with the AM/PM designator stripped of dots and upper-cased, e.g. 14:05

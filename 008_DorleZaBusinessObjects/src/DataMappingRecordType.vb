@@ -593,7 +593,7 @@ Public Class DataMappingRecordType : Inherits BaseBusinessClass
       ' 14:04.
       Dim dteOriginalDeletedDate As Date = rec.DeletedDate.AddMinutes(-1)
       ' Clearing the deleted date also clears RecordIsDeleted through the property setter.
-      rec.DeletedDate = Torvovia.Interfaces.Constants.EmptyDateValue()
+      rec.DeletedDate = Torvovia.Interfaces.Constants.EmptyDateValue
       ' The save runs full validation, so reactivation throws if another record now holds the
       ' same code.
       result = rec.SaveRecord()

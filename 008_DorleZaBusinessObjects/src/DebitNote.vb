@@ -1166,7 +1166,7 @@ Partial Public Class DebitNote
             oInvoiceApproval.EnforceDelete = EnforceDelete
 
             Dim filterArgs As New InvoiceApproval.FilterArguments()
-            filterArgs.InvoiceTypeId() = InvoiceType.DebitNote
+            filterArgs.InvoiceTypeId() = InvoiceType.InvoiceTypeIndex.DebitNote
             filterArgs.InvoiceId() = ID
             methodResultDelete = oInvoiceApproval.BulkDeleteRecordsByFilterArguments(filterArgs, EnforceDelete)
             If methodResultDelete.Result <> IMethodResult.MethodResultStatus.Success Then Return methodResultDelete

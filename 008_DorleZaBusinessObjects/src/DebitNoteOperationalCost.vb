@@ -1926,7 +1926,7 @@ INNER JOIN dbo.[Vendor] ON [dbo].[DebitNoteOperationalCost].[VendorId] = dbo.[Ve
     Public Function GetCharacteristics(ByVal value As Integer, ByVal deleted As Date) As IEnumerable(Of ICharacteristicValue) Implements ICharacteristicParent.GetCharacteristics
         Dim filterArgs = New OperationalCostCharacteristic.FilterArguments()
         With filterArgs
-            .CharacteristicParentId = Characteristic.ParentTypeName.DebitNoteOperationalCost
+            .CharacteristicParentId = CharacteristicParent.CharacteristicParentIndex.Debit
             .UniqueParentId = value
             .DeletedDate(">") = deleted
         End With

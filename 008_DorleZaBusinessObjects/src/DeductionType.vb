@@ -1678,7 +1678,7 @@ Public Class DeductionType
             .DeletedDate(">=") = value
             ' When hideOoTCalculation is set, deduction types using the OutOfTransitCalculation
             ' charge method are left out of the drop-down.
-            If hideOoTCalculation Then .ChargeMethodId("<>") = Global.DorleZa.BusinessObjects.ChargeMethod.ChargeMethods.OutOfTransitCalculation
+            If hideOoTCalculation Then .ChargeMethodId("<>") = Global.DorleZa.BusinessObjects.ChargeMethod.ChargeMethodIndex.OoTCalculation
         End With
         Return MyClass.FetchListForComboControl(_fa)
     End Function

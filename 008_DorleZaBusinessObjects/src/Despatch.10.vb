@@ -40,7 +40,7 @@ Partial Public Class Despatch
                 ' index fails and is returned as PassException.
                 EntityAddressId = myOrder.Customer.Entity.EntityAddresss(0).ID
                 SourceFacilityId = myPackrun.FacilityId
-                DespatchStatusId = Despatch.DespacthStatusList.Closed
+                DespatchStatusId = Despatch.DespatchStatusList.Closed
                 rtnResult = SaveRecord()
                 If rtnResult.Result <> IMethodResult.MethodResultStatus.OK Then Throw New ApplicationException("Unable to create new Return To Supplier Despatch for this packrun. " + vbNewLine + rtnResult.ErrorMessage)
             ElseIf rtnResult.Result <> IMethodResult.MethodResultStatus.OK Then

@@ -89,7 +89,7 @@ WHERE Despatch.SourceFacilityId = OrderLine.FacilityId
     filters.DeliveryRegionId("=") = regionId
 
     With New FreightTimes(Me.mSysArgs, Me.DbTransaction)
-      If .OpenRecordWithProperties(filters, {FreightTimes.ColumnNames.Days}).IsSuccessful Then
+      If .OpenRecordWithProperties(filters, {FreightTimes.FieldNames.Days}).IsSuccessful Then
         ' Only date parts are compared. For example, required 10 Mar with Days = 2 matches any
         ' despatch time on 8 Mar. No freight time row means False.
         If requiredDate.AddDays(-.Days).Date = despatchDate.Date Then
@@ -131,7 +131,7 @@ WHERE Despatch.SourceFacilityId = OrderLine.FacilityId
     fargs.FacilityId("=") = sourceFacilityId
     fargs.DeliveryRegionId("=") = regionId
 
-    If objFT.OpenRecordWithProperties(fargs, {FreightTimes.ColumnNames.Days}).IsSuccessful Then
+    If objFT.OpenRecordWithProperties(fargs, {FreightTimes.FieldNames.Days}).IsSuccessful Then
       ' The time part of requiredDate is kept. For example, required 10 Mar 08:00 with Days = 2
       ' gives 8 Mar 08:00. Without a freight time row, the passed despatchDate comes back
       ' unchanged.

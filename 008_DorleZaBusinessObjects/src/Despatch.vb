@@ -19,6 +19,11 @@ Partial Public Class Despatch
     Public Const ClassNameToText As String = "Despatch"
     Public Const TABLE_NAME As String = "[dbo].[Despatch]" ' default [dbo].[{ClassName}]
 
+    ''' <summary>Despatch status ids (DespatchStatusId).</summary>
+    Public Enum DespatchStatusList
+        Closed = 4 ' value not given by any caller
+    End Enum
+
     Private _order As Order
     Private _despatchStatus As DespatchStatus
     Private _entityAddress As EntityAddress

@@ -846,7 +846,7 @@ Required(ErrorMessage:="Pallet is required"), _
             " DespatchAllocatePalletId, DespatchID, PalletId, DeletedDate, CreatedDateTime, ConcurTimeStamp" & _
             " FROM [dbo].[DespatchAllocatePallet]"
         Dim myWhereSql As String = String.Empty
-        Using myDbCommand As DbCommand = mDb.CreateCommand(mDbTransaction, filterArgs, mySql, myWhereSql)
+        Using myDbCommand As DbCommand = Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, mySql, myWhereSql, "", "")
             datTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
         End Using
         For Each currentRow As DataRow In datTable.Rows
@@ -897,7 +897,7 @@ Required(ErrorMessage:="Pallet is required"), _
                 Throw New SystemException("filterArgs.OptionalStringArgument not supported.")
         End Select
         Dim myWhereSql As String = Data.CreateWhereFromArrayList(filterArgs)
-        Using myDbCommand As DbCommand = mDb.CreateCommand(mDbTransaction, filterArgs, mySql, myWhereSql, mySqlOrderBy, myOptionalJoins)
+        Using myDbCommand As DbCommand = Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, mySql, myWhereSql, mySqlOrderBy, myOptionalJoins)
             Return Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
         End Using
     End Function
@@ -1030,7 +1030,7 @@ Required(ErrorMessage:="Pallet is required"), _
             " DespatchAllocatePalletId, DespatchID, PalletId, DeletedDate, CreatedDateTime, ConcurTimeStamp" & _
             " FROM [dbo].[DespatchAllocatePallet]"
         Dim myWhereSql As String = String.Empty
-        Using myDbCommand As DbCommand = mDb.CreateCommand(mDbTransaction, filterArgs, mySql, myWhereSql)
+        Using myDbCommand As DbCommand = Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, mySql, myWhereSql, "", "")
             datTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
         End Using
         For Each currentRow As DataRow In datTable.Rows

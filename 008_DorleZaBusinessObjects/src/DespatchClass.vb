@@ -270,12 +270,12 @@ Partial Public Class Despatch
                     ' weight, Kg lines use the sub-product helper, and Pallet lines on
                     ' handling units counted at pallet level count distinct pallets. Any other
                     ' line counts despatch pack records.
-                    If orderline.OrderUnitTypeId = OrderUnitType.EnumOrderUnitType.Pack Then
+                    If orderline.OrderUnitTypeId = OrderUnitType.OrderUnitTypeIndex.Pack Then
                         Dim pCol As List(Of DespatchPack) = New DespatchPack(mSysArgs, trans).ListAsDespatchPacksByDispatchedOrderLineId(orderline.ID, Now)
                         despatchedQty = (From p As DespatchPack In pCol Select p.Pack.Weight).Sum
-                    ElseIf orderline.OrderUnitTypeId = OrderUnitType.EnumOrderUnitType.Kg Then
+                    ElseIf orderline.OrderUnitTypeId = OrderUnitType.OrderUnitTypeIndex.Kg Then
                         despatchedQty = SubProductQuantityHelper.OrderLineTotalDespatchedQuantity(mSysArgs, trans, orderline.ID)
-                    ElseIf orderline.OrderUnitTypeId = OrderUnitType.EnumOrderUnitType.Pallet AndAlso orderline.Product.HandlingUnit.CountUnitsAtPalletLevel Then
+                    ElseIf orderline.OrderUnitTypeId = OrderUnitType.OrderUnitTypeIndex.Pallet AndAlso orderline.Product.HandlingUnit.CountUnitsAtPalletLevel Then
                         despatchedQty = New DespatchPack(mSysArgs, trans).DistinctPalletsByOrderLineId(orderline.ID)
                     Else
                         despatchedQty = New DespatchPack(mSysArgs, trans).RecordCountByDispatchedOrderLineId(orderline.ID, Now)
@@ -285,10 +285,10 @@ Partial Public Class Despatch
                     ' allocated branch of their own and fall through to the record count.
                     If reg.UseAllocatedPalletStatus Then
                         loggingString &= "RecalculateOrderlines: " & "Using Use Allocated Pallet Status." & vbCrLf
-                        If orderline.OrderUnitTypeId = OrderUnitType.EnumOrderUnitType.Pack Then
+                        If orderline.OrderUnitTypeId = OrderUnitType.OrderUnitTypeIndex.Pack Then
                             Dim pCol As List(Of DespatchAllocatePack) = New DespatchAllocatePack(mSysArgs, trans).ListAsDespatchAllocatePacksByDespatchedOrderLineId(orderline.ID, Now)
                             allocatedQty = (From p As DespatchAllocatePack In pCol Select p.Pack.Weight).Sum
-                        ElseIf orderline.OrderUnitTypeId = OrderUnitType.EnumOrderUnitType.Pallet AndAlso orderline.Product.HandlingUnit.CountUnitsAtPalletLevel Then
+                        ElseIf orderline.OrderUnitTypeId = OrderUnitType.OrderUnitTypeIndex.Pallet AndAlso orderline.Product.HandlingUnit.CountUnitsAtPalletLevel Then
                             allocatedQty = New DespatchAllocatePack(mSysArgs, trans).DistinctPalletsByOrderLineId(orderline.ID)
                         Else
                             allocatedQty = New DespatchAllocatePack(mSysArgs, trans).RecordCountByDespatchedOrderLineId(orderline.ID, Now)

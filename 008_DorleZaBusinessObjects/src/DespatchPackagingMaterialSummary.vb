@@ -16,6 +16,7 @@ Public Class DespatchPackagingMaterialSummary
     Public SkipDbUniquesness As Boolean
 
     Private Const ConcurrencyErrorMessage As String = "This record has been modified by another user."
+    Private Const ConcurTimeStampFieldName As String = "ConcurTimeStamp"
 
     Private Const LIST_SQL As String = "SELECT DespatchPackagingMaterialSummaryId, PackagingMaterialId As [Packaging Material] FROM [dbo].[DespatchPackagingMaterialSummary]"
 

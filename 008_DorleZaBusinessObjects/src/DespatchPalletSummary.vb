@@ -32,6 +32,7 @@ Public Class DespatchPalletSummary
     ''' </summary>
     Private Const ConcurrencyErrorMessage As String =
 "This record has been modified by another user."
+    Private Const ConcurTimeStampFieldName As String = FieldNames.ConcurTimeStamp
 
     ''' <summary>
     ''' DespatchID is aliased as [Despatch]. ListAsDataTable appends the WHERE clause and then
@@ -134,7 +135,7 @@ Public Class DespatchPalletSummary
 
         Public Overloads Property ConcurTimeStamp(Optional ByVal arithOperator As String = "=") As [Byte]()
             Get
-                Return Me.GetFilterValue(Of [Byte]())(TABLE_NAME, "ConcurTimeStamp")
+                Return Me.GetFilterValue(Of [Byte]())(TABLE_NAME, "ConcurTimeStamp", Nothing)
             End Get
             Set(ByVal value As [Byte]())
                 SetFilter(TABLE_NAME, "ConcurTimeStamp", DbType.Binary, value, arithOperator)

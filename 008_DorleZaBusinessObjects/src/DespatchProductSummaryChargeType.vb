@@ -421,7 +421,7 @@ End Function
 Public Overrides Overloads Function SaveRecord(broadCastEvents As Boolean) As IMethodResult
 
   Dim MethRes As IMethodResult = New MethodResult
-  Dim Action As zalbeRexAction
+  Dim Action As IObjectEvents.zalbeRexAction
 
   If mbIsNew Then
     Action = IObjectEvents.zalbeRexAction.Add

@@ -691,7 +691,7 @@ Imports System.Linq.Expressions
             f.ClearFilterParameters()
             If RecordExists(f) Then
                 EnforceDelete = True
-                Dim mR = DeleteRecordsByFilterArguments(f,, True)
+                Dim mR = DeleteRecordsByFilterArguments(f, True, True)
                 If mR.Result <> IMethodResult.MethodResultStatus.Successful Then
                     Return mR
                 End If

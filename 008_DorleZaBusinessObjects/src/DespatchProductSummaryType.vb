@@ -12,6 +12,7 @@ Public Class DespatchProductSummaryType
 
     Public SkipDbUniquesness As Boolean
     Private Const ConcurrencyErrorMessage As String = "This record has been modified by another user."
+    Private Const WhereId As String = "WhereId"
 
     ''' <summary>
     ''' The code column is aliased, so a DataTable from ListAsDataTable shows it under "Despatch

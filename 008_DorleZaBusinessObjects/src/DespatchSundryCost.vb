@@ -1023,7 +1023,7 @@ Public Class DespatchSundryCost
         ' A cost type whose charge method is sale related, or whose analysis type is ProductCost,
         ' can be neither charged nor credited to the customer. The two flags are tested
         ' separately, so both errors can be reported together.
-        If ChargeMethod.SaleRelatedChargeMethods.Contains(Me.SundryCostType.ChargeMethodId) OrElse Me.SundryCostType.CostAnalysisTypeId = CostAnalysisType.ProductCost Then
+        If ChargeMethod.SaleRelatedChargeMethods.Contains(Me.SundryCostType.ChargeMethodId) OrElse Me.SundryCostType.CostAnalysisTypeId = CostAnalysisType.CostAnalysisTypeIndex.ProductCost Then
             If Me.CreditToCustomer Then
                 errors.Add(New ValidateRecordResult("CreditToCustomer", "This cost type does not support Credit To Customer."))
             End If

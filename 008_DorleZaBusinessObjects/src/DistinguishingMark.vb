@@ -29,6 +29,7 @@ Public Class DistinguishingMark
     Public Const TABLE_NAME As String = "[dbo].[DistinguishingMark]"
     Public SkipDbUniquesness As Boolean
     Private Const ConcurrencyErrorMessage As String = "This record has been modified by another user."
+    Private Const ConcurTimeStampFieldName As String = FieldNames.ConcurTimeStamp
 
 
     ' ----------------------------------------------------------------------------------------------------

@@ -34,6 +34,7 @@ Imports Torvovia.Interfaces
     Private _originalPicker As Picker
     Public SkipDbUniquesness As Boolean
     Private Const ConcurrencyErrorMessage As String = "This record has been modified by another user."
+    Private Const ConcurTimeStampFieldName As String = FieldNames.ConcurTimeStamp
     ''' <summary>
     ''' ListAsDataTable adds the WHERE clause built from the filter, then LIST_SQL_ORDER_BY, to
     ''' this select.

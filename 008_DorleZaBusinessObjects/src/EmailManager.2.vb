@@ -38,7 +38,7 @@ Public Class WebPortalControlLoads
                 filterObject.Id(">") = 0
             Else
                 ' Otherwise only the exact Ids in the user's rights list are returned.
-                filterObject("=") = userIds
+                filterObject.FacilityIds("=") = userIds
             End If
         End If
         Return (New Facility(sysArgs)).FetchListForComboControl(filterObject)
@@ -162,7 +162,7 @@ Public Class WebPortalControlLoads
             filterObject.DeletedDate(">") = Now
             filterObject.Id(">") = 0
         Else
-            filterObject("=") = userIds
+            filterObject.CustomerIds("=") = userIds
         End If
         Return (New Customer(sysArgs)).FetchListForComboControl(filterObject)
     End Function

@@ -41,6 +41,9 @@ Partial Public Class EntityType
 
     Public SkipDbUniquesness As Boolean
 	Private Const ConcurrencyErrorMessage As String = "This record has been modified by another user."
+	' The id of an unsaved row and the date that stands for no date.
+	Private Const DefaultId As Integer = 0
+	Private Const DefaultDate As Date = Nothing
 
     Private Const LIST_SQL As String = "SELECT EntityTypeId, EntityTypeDescription As [Entity Type Description] FROM [dbo].[EntityType]"
     Private Const LIST_SQL_ORDER_BY As String = " ORDER BY EntityTypeDescription"
@@ -1056,7 +1059,7 @@ Partial Public Class EntityType
 
 		Public Property Id(Optional ByVal arithOperator As String = "=") As Integer
 			Get
-				Return Me.GetFilterValue(Of Integer)(TABLE_NAME, "EntityTypeId", CInt(Me.DefaultId))
+				Return Me.GetFilterValue(Of Integer)(TABLE_NAME, "EntityTypeId", CInt(DefaultId))
 			End Get
 			Set(ByVal value As Integer)
 				Me.SetFilter(TABLE_NAME, "EntityTypeId", DbType.Int32, value, arithOperator)
@@ -1074,7 +1077,7 @@ Partial Public Class EntityType
 
 		Public Property CreatedDateTime(Optional ByVal arithOperator As String = "=") As Date
 			Get
-                Return Me.GetFilterValue(Of Date)(TABLE_NAME, "CreatedDateTime", Me.DefaultDate)
+                Return Me.GetFilterValue(Of Date)(TABLE_NAME, "CreatedDateTime", DefaultDate)
 			End Get
 			Set(ByVal value As Date)
                 Me.SetFilter(TABLE_NAME, "CreatedDateTime", DbType.DateTime, value, arithOperator)
@@ -1094,7 +1097,7 @@ Partial Public Class EntityType
 
 		Public Property DeletedDate(Optional ByVal arithOperator As String = "=") As Date
 			Get
-                Return Me.GetFilterValue(Of Date)(TABLE_NAME, "DeletedDate", Me.DefaultDate)
+                Return Me.GetFilterValue(Of Date)(TABLE_NAME, "DeletedDate", DefaultDate)
 			End Get
 			Set(ByVal value As Date)
                 Me.SetFilter(TABLE_NAME, "DeletedDate", DbType.DateTime, value, arithOperator)

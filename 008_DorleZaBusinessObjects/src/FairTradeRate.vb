@@ -1519,7 +1519,7 @@ Public Class FairTradeRate
         ' rate" apart from a zero rate. ValidateRecord refuses a zero rate, so 0 from here
         ' means no matching row.
         Return RadQueryBuilder.RadQueryBuilderUtils.BuildQuery(New FairTradeRate(sysArgs, dbTrans)).
-            Select(DISPLAY_FIELDNAME).
+            Select(Of FairTradeRate)(DISPLAY_FIELDNAME).
             ExecuteToList(Of Decimal)(0, fairTradeRateFiltArgs, False).FirstOrDefault()
     End Function
 

@@ -52,6 +52,7 @@ Public Class FileObjectType
         Order
         InwardsReceipt
         Packrun
+        CustomerOrder = Order
     End Enum
 
     ''' <summary>

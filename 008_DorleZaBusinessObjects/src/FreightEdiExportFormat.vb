@@ -9,6 +9,7 @@
 	Public SkipDbUniquesness As Boolean
 
 	Private Const ConcurrencyErrorMessage As String = "This record has been modified by another user."
+	Private Const ConcurTimeStampFieldName As String = "ConcurTimeStamp"
 
 	''' <summary>
 	''' The grid list selects only the Id, code and description, so no credentials appear in it.

@@ -786,7 +786,7 @@ Public Class FreshPlatformReportType
     Public Overridable Overloads Function FetchListTestUnique(ByVal datTable As DataTable, ByVal row As DataRow) As Boolean
         Dim uniqueFields() As String = {"FreshPlatformReportTypeDescription"}
         uniqueFields = MyBase.GetMappedFieldNames(uniqueFields)
-        Return datTable.IsRecordUniqueInDataTable(row, uniqueFields)
+        Return Torvovia.Core.Data.IsRecordUniqueInDataTable(datTable, row, uniqueFields)
     End Function
 
     Public Overrides Function FetchList(ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As Object

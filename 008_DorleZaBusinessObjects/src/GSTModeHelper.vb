@@ -15,6 +15,7 @@ Public NotInheritable Class GSTModeHelper
         Application = 1
         Customer = 2
         Product = 3
+        Inclusive = Application
     End Enum
 
     Private Sub New()

@@ -1444,7 +1444,7 @@ Public Class GardeLinApiConnectionFacility : Inherits Torvovia.Core.BaseBusiness
     ' Ids are queried in groups of 1000 to bound the size of each ID filter; for example, 2,500
     ' ids run as three queries of 1,000, 1,000 and 500.
     For Each idBatch In itemIds.InBatches(1000)
-      Dim dt As DataTable = New Facility(sysArgs, dbTrans).FetchListWithProperties(New Facility.FilterArguments With {.ID = idBatch.ToList}, Facility.FieldNames.ToArray)
+      Dim dt As DataTable = New Facility(sysArgs, dbTrans).FetchListWithProperties(New Facility.FilterArguments With {.FacilityIds = idBatch.ToList}, Facility.FieldNames.ToArray)
       For Each dr As DataRow In dt.Rows
         Dim itemObject As New Facility(sysArgs, dbTrans)
         itemObject.OpenRecordByDataRow(dr)

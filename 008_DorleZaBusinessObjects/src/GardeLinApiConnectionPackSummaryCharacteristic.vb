@@ -1096,7 +1096,7 @@ Public Class GardeLinApiConnectionPackSummaryCharacteristic
         Dim tmpCol As New List(Of GardeLinApiConnectionPackSummaryCharacteristic)
         'Create an SQL command object reference for passing into the Data Access Block query call
         'The function identifies the SQL for the interigation proccess so this can be tighlt controlled by the function
-        Dim tmpDataTable As DataTable = FetchListWithProperties(Of GardeLinApiConnectionPackSummaryCharacteristic)(filterArgs, propertyList)
+        Dim tmpDataTable As DataTable = CType(FetchListWithProperties(filterArgs, propertyList), DataTable)
         For Each row As DataRow In tmpDataTable.Rows
             Dim elm As New GardeLinApiConnectionPackSummaryCharacteristic(mSysArgs, mDbTransaction)
             elm.OpenRecordByDataRow(row)
@@ -1731,7 +1731,7 @@ Public Class GardeLinApiConnectionPackSummaryCharacteristic
         End Sub
         Public Property ConcurTimeStamp(Optional ByVal arithOperator As String = "=") As Byte()
             Get
-                Return GetFilterValue(Of Byte())(TABLE_NAME, "ConcurTimeStamp")
+                Return GetFilterValue(Of Byte())(TABLE_NAME, "ConcurTimeStamp", Nothing)
             End Get
             Set(ByVal Value As Byte())
                 SetFilter(TABLE_NAME, "ConcurTimeStamp", DbType.Binary, Value, arithOperator)

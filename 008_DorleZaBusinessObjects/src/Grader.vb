@@ -2201,7 +2201,7 @@ Public Class Grader : Inherits BaseBusinessClass
                         ' frequency gets nothing, and no error is raised.
                         Select Case grdr.PackrunCreationFrequencyId
                             Case 1
-                                packrunFilter.Ids("=") = CType(grdr.ID, Integer)
+                                packrunFilter.GraderId("=") = CType(grdr.ID, Integer)
                                 packrunFilter.PlantingId("=") = grdr.PlantingId
                                 packrunFilter.StartDateTime(">=") = Now.StartOfDay()
                                 packrunFilter.EndDateTime("<=") = Now.EndOfDay()

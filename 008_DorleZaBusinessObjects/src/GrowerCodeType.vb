@@ -464,7 +464,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
  Public Overrides Function OpenRecord(ByVal value As Object) As IMethodResult
 
    If CInt(value) = 0 Then
-     Return New MethodResult(MethodResultId:=IMethodResult.MethodResultStatus.RecordCannotBeDeleted, _
+     Return New MethodResult(eStatus:=IMethodResult.MethodResultStatus.RecordCannotBeDeleted, _
                                      errorMessage:="Unable to open record where Id has not been specified.")
    Else
      Dim filterArgs As New FilterArguments
@@ -594,7 +594,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
      If Data.ExecuteNonQuery(mSysArgs, mDbTransaction, saveCommand) = 0 Then
        ' No Rows affected
        ReOpenRequired = True
-       Return New MethodResult(MethodResultId:=IMethodResult.MethodResultStatus.RecordNotFound)
+       Return New MethodResult(eStatus:=IMethodResult.MethodResultStatus.RecordNotFound)
      Else
        ' Get the Id of the newly inserted record
        If mbIsNew Then
@@ -885,7 +885,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
    ' Equals on a boxed Integer matches only an Integer 0. A Long 0 or the string "0" is not
    ' caught here, and Nothing throws before any check.
    If value.Equals(0) Then
-     Return New MethodResult(MethodResultId:=IMethodResult.MethodResultStatus.RecordCannotBeDeleted, _
+     Return New MethodResult(eStatus:=IMethodResult.MethodResultStatus.RecordCannotBeDeleted, _
                                      errorMessage:="Unable to delete " & Me.ClassNameAsWords & " & record where GrowerCodeTypeId has not been specified.")
    End If
 
@@ -922,7 +922,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
      ' not earlier than the server date; otherwise active records would be skipped too.
      ' EnforceDelete bypasses the test.
      If (Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction)) And (EnforceDelete = False) Then
-       Return New MethodResult(MethodResultId:=IMethodResult.MethodResultStatus.Successful)
+       Return New MethodResult(eStatus:=IMethodResult.MethodResultStatus.Successful)
      End If
 
      If result.Result <> IMethodResult.MethodResultStatus.Successful Then
@@ -979,7 +979,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
      End If
      ' Return the result
-     Return New MethodResult(MethodResultId:=IMethodResult.MethodResultStatus.Successful)
+     Return New MethodResult(eStatus:=IMethodResult.MethodResultStatus.Successful)
 
    Catch ex As Exception
      ' A SqlException with this ErrorCode is reported through the foreign-key message helper. Any
@@ -1032,7 +1032,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
    If Len(result.ErrorMessage) > 0 Then
      Return result
    ElseIf ignoreWarnings Then
-     Return New MethodResult(MethodResultId:=IMethodResult.MethodResultStatus.Successful)
+     Return New MethodResult(eStatus:=IMethodResult.MethodResultStatus.Successful)
    Else
      If Len(result.WarningMessage) > 0 Then
        Return result

@@ -33,7 +33,7 @@ Public Class GrowerSummaryLabelDefinition
 
     Public Shared Function FillLabelData(ByVal args As PackingRequestArgs, ByVal sysArgs As ISystemArguments, ByVal labelTemplate As FixedLabelTemplate) As IMethodResult
 
-        Dim growerLabel As New GrowerSummaryLabel(labelTemplate.ID)
+        Dim growerLabel As New LabelData(labelTemplate.ID)
         Dim labelData As Dictionary(Of String, String) = growerLabel.LabelData
 
         With labelData

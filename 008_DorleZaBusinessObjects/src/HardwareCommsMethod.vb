@@ -15,6 +15,7 @@ Public Class HardwareCommsMethod
     Public SkipDbUniquesness As Boolean
 
     Private Const ConcurrencyErrorMessage As String = "This record has been modified by another user."
+    Private Const ConcurTimeStampFieldName As String = FieldNames.ConcurTimeStamp
 
 #Region " Constructors "
 

@@ -18,6 +18,11 @@ Public Interface ILabelData
     ''' </summary>
     Property FormattedLabelData() As Generic.Dictionary(Of String, String)
 
+    ''' <summary>
+    ''' Tag values, keyed by tag name
+    ''' </summary>
+    Property LabelData() As Generic.Dictionary(Of String, String)
+
     Property DuplicateLabelCount() As Integer
 
     ''' <summary>

@@ -54,6 +54,7 @@ Public Class IdentifyingTag
 #Region " Constant Declarations "
 
 	Const ConcurrencyErrorMessage As String = "This record has been modified by another user."
+	Private Const ConcurTimeStampField As String = FieldNames.ConcurTimeStamp
 	' Use these constants to prevent runtime errors when referencing field names in the database. 
 	' If database changes are made then these can be modified in one place.
 

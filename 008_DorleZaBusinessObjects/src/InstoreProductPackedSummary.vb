@@ -1113,7 +1113,7 @@ Public Class InstoreProductPackedSummary
             If mDataRow Is Nothing Then
                 NewData()
             End If
-            Torvovia.Core.RecordDataToDataRow(value, mDataRow)
+            Torvovia.Core.Data.RecordDataToDataRow(value, mDataRow)
             OldId = ID
             ' A key of 0 means the row has never been saved, so the next save inserts. OldId is
             ' set first so that an update targets the loaded key.

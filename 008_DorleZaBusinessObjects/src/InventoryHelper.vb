@@ -183,7 +183,7 @@ Public Class InventoryHelper
 												 ByVal palletQuantities As IEnumerable(Of Tuple(Of Integer, Integer)),
 												 Optional ByVal verifyPalletMarketsDelegate As VerifyPalletMarketsDelegate = Nothing) As IMethodResult
 
-		Return WrapActionInTransaction(sysArgs, Function(tx) AllocatePartPalletToDespatch(sysArgs, despatch, palletQuantities, tx, verifyPalletMarketsDelegate))
+		Return Torvovia.Core.Util.WrapActionInTransaction(sysArgs, Function(tx) AllocatePartPalletToDespatch(sysArgs, despatch, palletQuantities, tx, verifyPalletMarketsDelegate))
 	End Function
 
 	''' <summary>
@@ -240,7 +240,7 @@ Public Class InventoryHelper
 	End Function
 
 	Public Shared Function UnAllocatePartPalletsFromDespatch(ByVal sysArgs As ISystemArguments, ByVal selectedPalletPacks As DataTable, ByVal despatch As Despatch) As IMethodResult
-		Return WrapActionInTransaction(sysArgs, Function(tx) UnAllocatePartPalletsFromDespatch(sysArgs, selectedPalletPacks, despatch, tx))
+		Return Torvovia.Core.Util.WrapActionInTransaction(sysArgs, Function(tx) UnAllocatePartPalletsFromDespatch(sysArgs, selectedPalletPacks, despatch, tx))
 	End Function
 
 	''' <summary>
@@ -535,7 +535,7 @@ Public Class InventoryHelper
 				Dim startDate = row.Nz("PlantingStartDate", EmptyDateValue)
 				Dim endDate = row.Nz("PlantingEndDate", EmptyDateValue)
 				Dim batchHarvestDate = row.Nz("BatchHarvestDate", EmptyDateValue)
-				Dim seasonId = GetBusinessObjectId(Of Season)("SeasonCode",
+				Dim seasonId = Util.GetBusinessObjectId(Of Season)("SeasonCode",
 				                                                                   row.NzStr("PlantingSeasonCode"), False)
 				' An unknown or empty season code falls back to the registry default season.
 				If seasonId <= 0 Then
@@ -861,7 +861,7 @@ Public Class InventoryHelper
 		If Registry.AppReg(sysArgs).MarketerBySupplier AndAlso marketerId > 0 Then
 			Dim vwFilt As New vw_PalletSupplierMarketers.FilterArguments
 			vwFilt.PalletIds("=") = palletIds.ToList
-			Dim palLst = New vw_PalletSupplierMarketers(sysArgs).ListAsDataTable(vwFilt)
+			Dim palLst = New vw_PalletSupplierMarketers(sysArgs, Nothing).ListAsDataTable(vwFilt)
 			Dim marketerMismatchLst As New List(Of Integer)
 			Dim msg As String = ""
 			For Each palletId In palletIds

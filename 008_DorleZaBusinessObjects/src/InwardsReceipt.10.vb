@@ -92,7 +92,7 @@ Partial Public Class InwardsReceipt
                 Throw New Exception(String.Format("Cannot open product record, {0}", result.ErrorMessage))
             End If
             unitWeight = product.Weight
-            applicableProductToPalletType = product.ProductToPalletTypes.Where(Function(ptp) ptp.PalletType.PalletTypeId = binTypeId).FirstOrDefault()
+            applicableProductToPalletType = product.ProductToPalletTypes.Where(Function(ptp) ptp.PalletTypeId = binTypeId).FirstOrDefault()
             ' Without a usable link for this bin type, each bin holds one pack and keeps the
             ' product's own weight.
             If Not (applicableProductToPalletType Is Nothing) AndAlso applicableProductToPalletType.UnitsPerPallet > 0 Then
@@ -171,7 +171,7 @@ Partial Public Class InwardsReceipt
         Catch ex As Exception
             ' Every failure above, including a failed lookup, comes back as an Errored result
             ' rather than an exception.
-            Return New MethodResult(Constants.Errored, String.Format("Error processing quick receipt - {0}", ex.Message))
+            Return New MethodResult(IMethodResult.MethodResultStatus.Failed, String.Format("Error processing quick receipt - {0}", ex.Message))
         End Try
     End Function
 
@@ -237,7 +237,7 @@ Partial Public Class InwardsReceipt
             result = New MethodResult(MethodResultStatus.Success)
         Catch ex As Exception
             sysArgs.ObjectEvents.CacheDrop()
-            result = New MethodResult(Constants.Errored, String.Format("Could not create bins, {0}", ex.Message))
+            result = New MethodResult(IMethodResult.MethodResultStatus.Failed, String.Format("Could not create bins, {0}", ex.Message))
         End Try
         Return result
     End Function
@@ -295,7 +295,7 @@ Partial Public Class InwardsReceipt
     ''' </summary>
     Public Function ListReceiptedPalletsDetails(ByVal receiptId As Integer) As DataTable
         Dim arguments As FilterArguments = New FilterArguments()
-        arguments.InwardsReceiptId = receiptId
+        arguments.Id = receiptId
         ' Only packs whose pack link and pallet link name the same receipt and pallet are
         ' included.
         arguments.AddDefaultDeletedDateParameter("Pack", "DeletedDate")

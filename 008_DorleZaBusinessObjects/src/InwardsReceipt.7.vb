@@ -284,7 +284,7 @@ Facility ON InwardsReceipt.DestinationFacilityId = Facility.FacilityId"
     'if there is a group by clause it needs the fields we are selecting.
     sqlGroupBy = " GROUP BY dbo.InwardsReceipt.InwardsReceiptId, dbo.InwardsReceipt.InwardsReceiptNumber"
     'where argument
-    Dim sqlWhere As String = String.Format(" WHERE (dbo.ServiceInvoice.InvoiceTypeId = {0})", CInt(InvoiceType.InvoiceTypeIndex.StorageInvoice))
+    Dim sqlWhere As String = String.Format(" WHERE (dbo.ServiceInvoice.InvoiceTypeId = {0})", CInt(ServiceInvoiceType.ServiceInvoiceTypeIndex.InwardsInvoice))
 
     Return FetchListForComboControl(Nothing, sqlText, sqlWhere, sqlSort, sqlGroupBy)
   End Function

@@ -110,7 +110,7 @@ Partial Public Class InwardsReceipt
             ' This stays -1 unless the registry enables field pack quality. Even then it is
             ' applied only when the planting has internal pack quality.
             Dim fieldPackQualityId As Integer = -1
-            Dim defPackQualId As AppRegistryWraper = Registry.AppReg(mSysArgs, trans)
+            Dim defPackQualId As DorleZa.RegistryWrappers.AppRegistryWraper = Registry.AppReg(mSysArgs, trans)
             If defPackQualId.EnableFieldPackQuality Then
                 fieldPackQualityId = CType(defPackQualId.DefaultFieldPackQualityId, Integer)
             End If
@@ -290,7 +290,7 @@ Partial Public Class InwardsReceipt
                                    facilityId As Integer,
                                    receiptId As Integer,
                                    ByRef errMsg As String,
-                                   skipReceiptValidation As Boolean,
+                                   Optional skipReceiptValidation As Boolean = False,
                                    Optional trans As Common.DbTransaction = Nothing,
                                    Optional updatePackagingInventory As Boolean = True,
                                    Optional deviceName As String = "",

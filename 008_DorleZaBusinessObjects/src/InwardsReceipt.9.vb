@@ -37,7 +37,7 @@ Partial Public Class InwardsReceipt
             End If
 
             ' The registry is read through the same transaction as the summary updates.
-            Dim appRegBo As AppRegistryWraper = RegistryWrappers.Registry.AppReg(mSysArgs, trans)
+            Dim appRegBo As AppRegistryWraper = Registry.AppReg(mSysArgs, trans)
 
             Dim usePackagingUsage As Boolean = appRegBo.UsePackagingUsage
             Dim trackPackagingUsage As Boolean = appRegBo.TrackPackagingUsage
@@ -179,7 +179,7 @@ Partial Public Class InwardsReceipt
             .DestinationFacilityId = facilityId
             .Truck = truck
             .Driver = driver
-            .InwardsReceiptTypeId = InwardsReceiptType.Scanned
+            .InwardsReceiptTypeId = InwardsReceiptType.InwardsReceiptTypeIndex.FromSupplier
             ' ExternalLoadRef is filled only on request, but ExternalLoadNumber is always set.
             If populateLoadRefWithNum Then
                 .ExternalLoadRef = externalLoadNo
@@ -220,7 +220,7 @@ Partial Public Class InwardsReceipt
             .Truck = Truck
             .Driver = Driver
             .ExternalLoadNumber = LoadNumber
-            .InwardsReceiptTypeId = InwardsReceiptType.Transfer
+            .InwardsReceiptTypeId = InwardsReceiptType.InwardsReceiptTypeIndex.FromFacility
             .TransportCompanyId = transportCompanyId
             .IntendedRunTypeId = intendedRunTypeId
 
@@ -326,7 +326,7 @@ Partial Public Class InwardsReceipt
                 ' back grouped by status in order of first appearance, so pallet number order
                 ' holds only within each status.
                 For Each grpFields As System.Linq.IGrouping(Of Integer, DataRow) In tbl.AsEnumerable.GroupBy(Function(row) Torvovia.Core.RadExtensions.NzInt(row, "PalletStatusId")) _
-                        .Where(Function(group1) CInt(group1.ElementAtOrDefault(0).Item("PalletStatusId")) <> PalletStatusType.Destroyed)
+                        .Where(Function(group1) CInt(group1.ElementAtOrDefault(0).Item("PalletStatusId")) <> PalletStatus.PalletStatusIndex.Deleted)
                     filteredTable.Merge(grpFields.CopyToDataTable)
                 Next
 
@@ -450,7 +450,7 @@ Partial Public Class InwardsReceipt
         args.Id("=") = receiptId
 
         ' Only in-store pallets whose produce requires inwards weights are listed.
-        Dim parameter As New Torvovia.Core.FilterParameter("[dbo].[Pallet]", "PalletStatusId", DbType.Int32, PalletStatusType.Instore, "=")
+        Dim parameter As New Torvovia.Core.FilterParameter("[dbo].[Pallet]", "PalletStatusId", DbType.Int32, PalletStatus.PalletStatusIndex.Instore, "=")
         args.FilterParameters.Add(parameter)
 
         parameter = New Torvovia.Core.FilterParameter("[dbo].[Produce]", "RequiresInwardsWeights", DbType.Boolean, True, "=")

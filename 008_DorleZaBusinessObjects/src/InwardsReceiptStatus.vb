@@ -29,6 +29,7 @@ Public Class InwardsReceiptStatus
 		Inbound = 1
 		Processing = 2
 		Received = 3
+		Occupied = Received
 	End Enum
 	''' <summary>
 	''' Maps property names to column names for filter expressions. Any member not listed here

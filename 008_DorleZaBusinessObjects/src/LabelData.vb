@@ -28,7 +28,7 @@ Public Class LabelData
 	''' Keys are tag names such as KiwiBinCardLabelDefinition.Tags and are matched
 	''' case-sensitively.
 	''' </summary>
-	Public Property LabelData As System.Collections.Generic.Dictionary(Of String, String)
+	Public Property LabelData As System.Collections.Generic.Dictionary(Of String, String) Implements ILabelData.LabelData
 
 	Public Property ErrorMessage As String Implements ILabelData.ErrorMessage
 

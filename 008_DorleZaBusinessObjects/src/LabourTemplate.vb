@@ -642,7 +642,7 @@ Public Class LabourTemplate
     ' On insert the stamp parameter is output only, because a new row has no stamp yet. On update
     ' it is InputOutput: it carries the loaded stamp into the WHERE clause and brings back the new
     ' one.
-    Dim myParam As SqlClient.SqlParameter = CType(myDbCommand, SqlClient.SqlCommand).Parameters.Add("@" & FieldNames.ConcurTimeStamp, SqlDbType.Binary, 14)
+    Dim myParam As System.Data.SqlClient.SqlParameter = CType(myDbCommand, System.Data.SqlClient.SqlCommand).Parameters.Add("@" & FieldNames.ConcurTimeStamp, SqlDbType.Binary, 14)
     If bIsInsert Then
       myParam.Direction = ParameterDirection.Output
     Else
@@ -756,7 +756,7 @@ Public Class LabourTemplate
           Return New MethodResult(IMethodResult.MethodResultStatus.Passed)
 
         Catch ex As Exception
-          If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+          If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           Else
             Return New MethodResult("Error Deleting 'Labour Template' Record: " & ex.Message, ex)

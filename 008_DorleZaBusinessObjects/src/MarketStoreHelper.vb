@@ -60,7 +60,7 @@ Public Class MarketStoreHelper
             dr("InvoiceDate") = Now.ToString("dd/MM/yyyy")
 
             dt.Rows.Add(dr)
-            dt.TableName = System.Enum.GetName(GetType(CsvFileWriter.CsvTableNames), CsvFileWriter.CsvTableNames.Header)
+            dt.TableName = System.Enum.GetName(GetType(CsvFileWriter.CsvTableNames), CsvFileWriter.CsvTableNames.HeaderLines)
 
             _csvDs.Tables.Add(dt)
         End If
@@ -156,7 +156,7 @@ Public Class MarketStoreHelper
                 siLines = Nothing
             Next
 
-            dt.TableName = System.Enum.GetName(GetType(CsvFileWriter.CsvTableNames), CsvFileWriter.CsvTableNames.Body)
+            dt.TableName = System.Enum.GetName(GetType(CsvFileWriter.CsvTableNames), CsvFileWriter.CsvTableNames.DetailLines)
             _csvDs.Tables.Add(dt)
         End If
 
@@ -177,7 +177,7 @@ Public Class MarketStoreHelper
             dr("Total") = String.Format("${0:0.00}", _runningTotal)
 
             dt.Rows.Add(dr)
-            dt.TableName = System.Enum.GetName(GetType(CsvFileWriter.CsvTableNames), CsvFileWriter.CsvTableNames.Transaction)
+            dt.TableName = System.Enum.GetName(GetType(CsvFileWriter.CsvTableNames), CsvFileWriter.CsvTableNames.FooterLines)
 
             _csvDs.Tables.Add(dt)
         End If

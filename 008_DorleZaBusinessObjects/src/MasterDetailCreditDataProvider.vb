@@ -152,7 +152,7 @@ Public Class MasterDetailCreditDataProvider
         If orderTypeId = 1 Then
             pallets.PalletStatusId("=") = 2
         End If
-        Dim dt = New vw_PalletListForReturn(_sysArgs).ListAsDataTable(args)
+        Dim dt = New vw_PalletListForReturn(_sysArgs, Nothing).ListAsDataTable(args)
         ' The returned table must carry a PalletNumber column, since that name is passed as every
         ' grouping argument here.
         Return GetDataSetFromDataTable(dt, {"PalletNumber"}, "PalletNumber", "PalletNumber")

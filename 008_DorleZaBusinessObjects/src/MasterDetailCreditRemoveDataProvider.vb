@@ -98,7 +98,7 @@ Public Class MasterDetailCreditRemoveDataProvider
         fa.CreditNoteId("=") = creditNoteId
         ' Only the credit note id is passed to the view, so any other incoming filter parameters
         ' are not applied to this list.
-        Dim dt = New vw_CreditNotePackPalletSummary(_sysArgs).ListAsDataTable(fa)
+        Dim dt = New vw_CreditNotePackPalletSummary(_sysArgs, Nothing).ListAsDataTable(fa)
         ' Rows are grouped on the "Pallet" column of the credit note view, not on "PalletNumber"
         ' as for orders. The view's table must carry that column.
         Return GetDataSetFromDataTable(dt, {"Pallet"}, "Pallet", "Pallet")

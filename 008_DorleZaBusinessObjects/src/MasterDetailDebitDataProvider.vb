@@ -105,11 +105,11 @@ Public Class MasterDetailDebitDataProvider : Inherits MasterDetailBaseDataProvid
         'if return then limit to produced pallets only as 
         'purchase orders can only return unsold produced stock
         If orderType = 1 Then
-            filterArgs.PalletStatusId("=") = PalletStatusHelper.eStatus.Produced
+            filterArgs.PalletStatusId("=") = PalletStatus.PalletStatusIndex.Instore
         End If
 
 
-        Dim masterDt As DataTable = New vw_PalletListForReturn(_sysArgs).ListAsDataTable(args)
+        Dim masterDt As DataTable = New vw_PalletListForReturn(_sysArgs, Nothing).ListAsDataTable(args)
         ' Grouping and both sides of the relation use PalletNumber. Each master row is therefore
         ' one pallet, and its detail rows are that pallet's rows from the view.
         Return GetDataSetFromDataTable(masterDt, {NameOf(vw_PalletListForReturn.PalletNumber)}, NameOf(vw_PalletListForReturn.PalletNumber), NameOf(vw_PalletListForReturn.PalletNumber))

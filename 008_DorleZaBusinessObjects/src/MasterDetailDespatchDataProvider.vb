@@ -120,9 +120,9 @@ Public Class MasterDetailDespatchDataProvider
         ' A list of despatch ids or a single id is accepted. CInt throws on a value that
         ' cannot convert.
         If TypeOf (kId) Is IList Then
-            fltArgs.DespatchIds(cp:="=") = CType(kId, IList)
+            fltArgs.DespatchIds("=") = CType(kId, IList)
         Else
-            fltArgs.DespatchIds(cp:="=") = {CInt(kId)}.ToList
+            fltArgs.DespatchIds("=") = {CInt(kId)}.ToList
         End If
         Dim vw As New vw_DespatchPackPalletSummary(_sysArgs, Nothing)
         Dim dt = vw.ListAsDataTable(args)

@@ -99,7 +99,7 @@ Public Class MasterDetailInwardsReceiptDataProvider
         ' before them. Until then they leave out Pick Rate.
         _requiresPickRate = ir.Supplier.RequiresPickRate
 
-        Dim dtTmp = (New InwardsReceipt(_sysArgs)).InwardReceiptPalletSummary(inwardReceiptId)
+        Dim dtTmp = (New InwardsReceipt(_sysArgs)).InwardReceiptPalletSummary(inwardReceiptId, False)
 
         Return GetDataSetFromDataTable(dtTmp, {"PalletId"}, "PalletId", "SourcePalletId")
     End Function

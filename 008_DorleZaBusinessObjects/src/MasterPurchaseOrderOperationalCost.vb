@@ -1702,7 +1702,7 @@ Public Class MasterPurchaseOrderOperationalCost : Inherits BaseBusinessClass
     End Property
     Public Function GetCharacteristics(value As Integer, deleted As Date) As IEnumerable(Of ICharacteristicValue) Implements ICharacteristicParent.GetCharacteristics
         Dim filterArgs = New OperationalCostCharacteristic.FilterArguments
-        filterArgs.CharacteristicParentId("=") = CharacteristicParents.MasterPurchaseOrderOperationalCost
+        filterArgs.CharacteristicParentId("=") = CharacteristicParent.CharacteristicParentIndex.MasterPurchaseOrder
         filterArgs.UniqueParentId("=") = value
         ' The comparison is strictly greater than, unlike the >= used by the list helpers, so
         ' characteristics whose DeletedDate equals deleted are excluded.

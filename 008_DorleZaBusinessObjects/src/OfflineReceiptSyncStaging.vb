@@ -290,7 +290,7 @@ Partial Public Class OfflineReceiptSyncStaging
         mDataRow = CreateDataRow()
         ' CreatedDateTime is set from the client clock and is not among the INSERT columns. This
         ' value stays in memory only and is not written by SaveRecord.
-        mDataRow(FieldNames.CreatedDateTime) = DateTime.Now
+        mDataRow(FieldNames.CreatedDateTime) = Date.Now
         ' A new record starts active.
         mDataRow(FieldNames.DeletedDate) = Constants.EmptyDateValue
     End Sub
@@ -709,7 +709,7 @@ Partial Public Class OfflineReceiptSyncStaging
         Dim subObj = New OfflineReceiptSyncError(mSysArgs, mDbTransaction)
         ' DateTime.Now from the client clock is passed as the deleted-date bound for the child
         ' count.
-        Dim recordCount = subObj.RecordCountByOfflineReceiptSyncStagingId(CInt(value), DateTime.Now)
+        Dim recordCount = subObj.RecordCountByOfflineReceiptSyncStagingId(CInt(value), Date.Now)
         ' Existing sync-error records only add a warning, never an error, so they cannot stop a
         ' delete when warnings are ignored.
         If recordCount > 0 Then myResult.WarningMessage &= myClassNameAsWords & " is currently assigned to " & recordCount & " " & subObj.ClassNameAsWords & " record(s)." & vbCrLf

@@ -1764,7 +1764,7 @@ Public Class OperationalCostCharacteristic
                 Dim excludedFields As String() = {FieldNames.OperationalCostCharacteristicId, FieldNames.CreatedDateTime, FieldNames.ConcurTimeStamp}
                 With objOperationalCostCharacteristic
                     .AddNew()
-                    EnumerableExtensions.PopulatePropertiesFromDataRow(objOperationalCostCharacteristic, datRow, excludedFields)
+                    .PopulatePropertiesFromDataRow(datRow, excludedFields)
                     .UniqueParentId = newCostId
                     ' Each save runs full validation, including the duplicate check against
                     ' newCostId, and sends its own cost recalculation notification. The first

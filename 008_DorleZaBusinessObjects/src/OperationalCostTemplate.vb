@@ -1370,11 +1370,11 @@ WHERE (OperationalCostTemplateId = @TemplateId)"
             .DeletedDate(">") = deleted
         End With
 
-        Return (New OperationalCostCharacteristic(mSysArgs, mDbTransaction)).ListAsOperationalCostCharacteristicsWithProperties(args,
+        Return (New OperationalCostCharacteristic(mSysArgs, mDbTransaction)).ListAsOperationalCostCharacteristicsWithProperties(args, {
                                                                    OperationalCostCharacteristic.FieldNames.CharacteristicValue,
                                                                    OperationalCostCharacteristic.FieldNames.CharacteristicTypeId,
                                                                    OperationalCostCharacteristic.FieldNames.FromDate,
-                                                                   OperationalCostCharacteristic.FieldNames.ToDate)
+                                                                   OperationalCostCharacteristic.FieldNames.ToDate})
     End Function
 
     Public Function ListAsDataTableById(objectId As Integer) As DataTable Implements ICharacteristicParent.ListAsDataTableById

@@ -71,7 +71,7 @@ Public Class OperationalCostTemplateLine
                 With fa
                     ' Characteristics are keyed by the parent type and this line's id, so the same
                     ' table can hold characteristics for other parent types.
-                    .CharacteristicParentId = CInt(ParentObjectTypes.OperationalCostTemplateLine)
+                    .CharacteristicParentId = CInt(CharacteristicParent.CharacteristicParentIndex.Template)
                     .UniqueParentId = CInt(ID)
                     Return cc.ListAsOperationalCostCharacteristicsWithProperties(fa, {OperationalCostCharacteristic.FieldNames.FromDate, OperationalCostCharacteristic.FieldNames.ToDate, OperationalCostCharacteristic.FieldNames.CharacteristicTypeId, OperationalCostCharacteristic.FieldNames.CharacteristicValue})
                 End With
@@ -1692,7 +1692,7 @@ Public Class OperationalCostTemplateLine
     Public Function GetCharacteristics(value As Integer, deleted As Date) As IEnumerable(Of Interfaces.ICharacteristicValue) Implements Interfaces.ICharacteristicParent.GetCharacteristics
         Dim fa As New OperationalCostCharacteristic.FilterArguments
         With fa
-            .CharacteristicParentId = CInt(ParentObjectTypes.OperationalCostTemplateLine)
+            .CharacteristicParentId = CInt(CharacteristicParent.CharacteristicParentIndex.Template)
             .UniqueParentId = value
             .DeletedDate = deleted
             Return New OperationalCostCharacteristic(mSysArgs, mDbTransaction).ListAsOperationalCostCharacteristicsWithProperties(fa, {OperationalCostCharacteristic.FieldNames.CharacteristicValue,

@@ -82,8 +82,8 @@ Partial Public Class Order
             ' The Char converts to the "=" operator string taken by the default Id property, which
             ' filters on OrderID.
             args("="c) = Me.ID
-            args.FilterParameters.Add(New FilterParameter(Despatch.TABLE_NAME, Despatch.DELETED_DATE_FIELD, DbType.DateTime, Constants.EmptyDateValue, , "DespatchDeletedDate"))
-            args.FilterParameters.Add(New FilterParameter(DespatchPallet.TABLE_NAME, DespatchPallet.DELETED_DATE_FIELD, DbType.DateTime, Constants.EmptyDateValue, , "DespatchPalletDeletedDate"))
+            args.FilterParameters.Add(New FilterParameter(Despatch.TABLE_NAME, Despatch.FieldNames.DeletedDate, DbType.DateTime, Constants.EmptyDateValue, "=", "DespatchDeletedDate"))
+            args.FilterParameters.Add(New FilterParameter(DespatchPallet.TABLE_NAME, DespatchPallet.FieldNames.DeletedDate, DbType.DateTime, Constants.EmptyDateValue, "=", "DespatchPalletDeletedDate"))
 
             Const commandText As String = _
                 "SELECT COUNT(DespatchPallet.DespatchPalletId) AS Expr1 " & _

@@ -461,12 +461,12 @@ Partial Public Class Order
     Public Function GetOrderLines(orderProduct As Boolean) As IEnumerable(Of OrderLine)
         ' OrderProduct = True selects the lines that define the allowed produce. False selects the
         ' rest.
-        Return OrderLines.Where(Function(line) line.OrderProduct = orderProduct)
+        Return OrderLines.Where(Function(line) line.IsOrderedProduct = orderProduct)
     End Function
 
     Public Function ValidProduceIds() As IEnumerable(Of Integer)
         Dim lines As IEnumerable(Of OrderLine) = GetOrderLines(True)
-        Return lines.Select(Function(line) line.ProduceId)
+        Return lines.Select(Function(line) line.Product.ProduceId)
     End Function
 
     Public Function ProduceValid(produceId As Integer) As Boolean
@@ -490,7 +490,7 @@ Partial Public Class Order
         mDataRow("CreatedDateTime") = Date.Now
         ' New rows carry EmptyDateValue rather than DBNull in DeletedDate.
         mDataRow("DeletedDate") = EmptyDateValue
-        OrderStatusId = OrderStatus.Active
+        OrderStatusId = OrderStatus.OrderStatusIndex.Current
         OrderDate = Date.Now
         RequiredDate = Now
         ExchangeRate = 1
@@ -629,9 +629,9 @@ Partial Public Class Order
 
         Dim creditNotes = GetCreditNotes()
 
-        ' A transfer-credit order may not have credit notes. The check runs only when there are
+        ' A transfer order may not have credit notes. The check runs only when there are
         ' changes to save.
-        If creditNotes.Count > 0 AndAlso OrderTypeId = OrderType.TransferCredit Then
+        If creditNotes.Count > 0 AndAlso OrderTypeId = OrderType.OrderTypeIndex.Transfer Then
             ValidationResults.Add(New ValidateRecordResult("OrderTypeID", "Order has credit notes associated with it, cannot save as a transfer."))
             Return New MethodResult(ValidationResults)
         End If

@@ -59,7 +59,7 @@ Partial Public Class Order
         ' VersionNo. Names are mapped to the table's column names before the check.
         Dim fieldNames As String() = {"OrderNumber", "VersionNo"}
         fieldNames = GetMappedFieldNames(fieldNames)
-        Return datTable.IsRecordUniqueInDataTable(row, fieldNames)
+        Return Torvovia.Core.Data.IsRecordUniqueInDataTable(datTable, row, fieldNames)
     End Function
 
     ''' <summary>

@@ -64,11 +64,11 @@ Public Structure OrderAllocationOptions
             ' at this point, whatever the customer says.
             StrictValidation = StrictValidation AndAlso
                                (Not reg.OverrideStrictDespatchModeForTransfers OrElse
-                               (order.OrderTypeId <> BusinessObjects.OrderType.Transfer))
+                               (order.OrderTypeId <> BusinessObjects.OrderType.OrderTypeIndex.Transfer))
 
             ' The facility check runs last, so a facility that specifies transfer validation
             ' decides strictness for transfers, even after the override above.
-            If order.OrderTypeId = BusinessObjects.OrderType.Transfer Then
+            If order.OrderTypeId = BusinessObjects.OrderType.OrderTypeIndex.Transfer Then
                 With order.Facility
                     If .SpecifyTransferValidation Then
                         StrictValidation = .StrictTransferValidation

@@ -526,7 +526,7 @@ Partial Public Class OrderLine
         ' Sub products must use order unit type 4 and no other product may; the messages name
         ' that type Mix Count.
         Select Case FetchOrderLineProductRelationType(ProductId)
-            Case OrderLine.ProductRelationTypeIndex.SubProduct
+            Case ProductRelationType.ProductRelationTypeIndex.SubProduct
                 If OrderUnitTypeId <> 4 Then
                     errors.Add(New Torvovia.Core.ValidateRecordResult("OrderUnitTypeID", "Order Unit Type must be set to Mix Count for sub products."))
                 End If

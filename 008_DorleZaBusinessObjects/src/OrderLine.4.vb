@@ -23,33 +23,33 @@ Partial Public Class OrderLine
         Dim filterArgs As New FilterArguments
         filterArgs.DeletedDate(">=") = deletedDate
         filterArgs.OrderedProductOrderLineId("=") = value
-        Return MyBase.FetchListForComboControl(filterArgs)
+        Return Me.FetchListForComboControl(filterArgs)
     End Function
 
     Public Function OrderLinesByFacilityId(ByVal value As Integer, ByVal deletedDate As Date) As IQueryable(Of OrderLine)
         Dim filterArgs As New FilterArguments
         filterArgs.DeletedDate(">=") = deletedDate
         filterArgs.FacilityId("=") = value
-        Return MyBase.OrderLines(filterArgs)
+        Return Me.OrderLines(filterArgs)
     End Function
     Public Function ListAsDataTableByFacilityId(ByVal value As Integer, ByVal deletedDate As Date) As DataTable
         Dim filterArgs As New FilterArguments
         filterArgs.DeletedDate(">=") = deletedDate
         filterArgs.FacilityId("=") = value
-        Return MyBase.ListAsDataTable(filterArgs)
+        Return Me.ListAsDataTable(filterArgs)
     End Function
     Public Function ListAsOrderLinesByFacilityId(ByVal value As Integer, ByVal deletedDate As Date) As List(Of OrderLine)
         Dim filterArgs As New FilterArguments
         filterArgs.DeletedDate(">=") = deletedDate
         filterArgs.FacilityId("=") = value
-        Return MyBase.ListAsOrderLines(filterArgs)
+        Return Me.ListAsOrderLines(filterArgs)
     End Function
 
     Public Function FetchListForComboControlByFacilityId(ByVal value As Integer, ByVal deletedDate As Date) As DataTable
         Dim filterArgs As New FilterArguments
         filterArgs.DeletedDate(">=") = deletedDate
         filterArgs.FacilityId("=") = value
-        Return MyBase.FetchListForComboControl(filterArgs)
+        Return Me.FetchListForComboControl(filterArgs)
     End Function
 
     Public Shadows Function RecordCountByOrderId(ByVal value As Integer, ByVal deletedDate As Date) As Integer
@@ -468,14 +468,14 @@ OrderLine.POLineQuantity
         ' Summary lines of ordered products are excluded; ListAsOrderLinesWithOrderedByOrderId
         ' returns both kinds.
         filterArgs.IsOrderedProduct("=") = False
-        Return MyBase.ListAsOrderLines(filterArgs)
+        Return Me.ListAsOrderLines(filterArgs)
     End Function
 
     Public Function ListAsOrderLinesWithOrderedByOrderId(ByVal value As Integer, deletedDate As Date) As List(Of OrderLine)
         Dim filterArgs As New FilterArguments
         filterArgs.DeletedDate(">=") = deletedDate
         filterArgs.OrderId("=") = value
-        Return MyBase.ListAsOrderLines(filterArgs, True)
+        Return Me.ListAsOrderLines(filterArgs, True)
     End Function
 
     Public Function ListAsOrderedLinesdByOrderId(ByVal value As Integer, deletedDate As Date) As List(Of OrderLine)
@@ -487,7 +487,7 @@ OrderLine.POLineQuantity
             ' order comes back, not only ordered-product lines.
             If Registry.AppReg(Me.mSysArgs).UseOrderProductsV2 Then .IsOrderedProduct("=") = True
         End With
-        Return MyBase.ListAsOrderLines(filterArgs, True)
+        Return Me.ListAsOrderLines(filterArgs, True)
     End Function
 
     Public Function RecalculateOrderedProductLineSummary(ByVal orderedProductLineId As Integer) As IMethodResult

@@ -16,6 +16,7 @@ Partial Public Class OrderLine
 
     Public SkipDbUniquesness As Boolean
     Private Const ConcurrencyErrorMessage As String = "This record has been modified by another user."
+    Private Const ConcurTimeStampParameterName As String = "ConcurTimeStamp"
     ''' <summary>
     ''' LineNumber is aliased as [Line Number] for display in lists, while the key column keeps its
     ''' real name for value binding.

@@ -78,7 +78,7 @@ Public Class OrderLineDespatchPalletQuantityManager
                 'Just give back a generic sub product order line
                 line = New OrderLine(_sysArgs, _tran)
                 line.ID = -2
-                line.OrderUnitTypeId = UnitType.SubProduct
+                line.OrderUnitTypeId = OrderUnitType.OrderUnitTypeIndex.MixCount
             Else
                 ' Nothing when no order line matches the product.
                 line = Allocator.PossibleOrderLines(New OrderAllocationKey(productId, -1)).FirstOrDefault()

@@ -245,7 +245,7 @@ Public Class OrderLineDespatchPalletValidator
 
         Dim pps As New PackToSubProduct(_SysArgs, _trans)
         Dim psArgs As New PackToSubProduct.FilterArguments
-        psArgs("=") = pallet.Packs.Select(Function(p) CInt(p.ID)).ToList
+        psArgs.PackIds("=") = pallet.Packs.Select(Function(p) CInt(p.ID)).ToList
         ' Sub-product rows for every pack on the pallet are fetched in one query and filtered per
         ' product group below.
         Dim packLookup As DataTable = pps.ListAsDataTable(psArgs)

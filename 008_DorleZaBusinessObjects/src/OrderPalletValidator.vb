@@ -283,7 +283,7 @@ Public Class OrderPalletValidator
             ' When the line is not ordered in packs and units are counted at pallet level,
             ' only the first group is allocated. The pallet then counts once, not once per
             ' product.
-            If orderLine.OrderUnitTypeId <> UnitType.Packs Then
+            If orderLine.OrderUnitTypeId <> OrderUnitType.OrderUnitTypeIndex.Pack Then
                 If countUnitsAtPalletLevel Then
                     Exit For ' Only allocate single pack if we are not allocating units 
                 End If

@@ -184,7 +184,7 @@ Public Class OrderPalletValidatorCommon
 
                     Else
                         ' Only seed orders are checked against product issue quantities.
-                        If order.OrderTypeId = OrderType.TypeEnum.SeedOrder Then
+                        If order.OrderTypeId = OrderType.OrderTypeIndex.SeedPlanting Then
                             Dim rslt As IMethodResult
                             rslt = ValidatePalletForSeedOrder(sysArgs, trans, order, despatchId, pallet)
                             If Not rslt.Result = IMethodResult.MethodResultStatus.Success Then

@@ -2066,12 +2066,12 @@ WHERE OrderTemplateId = @OrderTemplateId and IsOrderedProduct = @IsOrderedProduc
                 ' greater than 0, so the -1 defaults of a new template are never written onto the
                 ' order.
                 Select Case Me.OrderTypeId
-                    Case OrderTypeEnum.Sales
+                    Case OrderType.OrderTypeIndex.Sale
                         If Me.CustomerId > 0 Then .CustomerId = Me.CustomerId
-                    Case OrderTypeEnum.Transfer
+                    Case OrderType.OrderTypeIndex.Transfer
                         If Me.DestinationFacilityId > 0 Then .FacilityId = Me.DestinationFacilityId
 
-                    Case OrderTypeEnum.Both
+                    Case OrderType.OrderTypeIndex.SaleAndTransfer
                If Me.DestinationFacilityId > 0 Then .FacilityId = Me.DestinationFacilityId
                If Me.CustomerId > 0 Then .CustomerId = Me.CustomerId
             End Select
@@ -2150,11 +2150,11 @@ WHERE OrderTemplateId = @OrderTemplateId and IsOrderedProduct = @IsOrderedProduc
                 ' MarketId below is always copied, including 0 or -1.
                 If Me.OrderTypeId > 0 Then .OrderTypeId = Me.OrderTypeId
                 Select Case Me.OrderTypeId
-                    Case OrderTypeEnum.Sales
+                    Case OrderType.OrderTypeIndex.Sale
                         If Me.CustomerId > 0 Then .CustomerId = Me.CustomerId
-                    Case OrderTypeEnum.Transfer
+                    Case OrderType.OrderTypeIndex.Transfer
                         If Me.DestinationFacilityId > 0 Then .FacilityId = Me.DestinationFacilityId
-                    Case OrderTypeEnum.Both
+                    Case OrderType.OrderTypeIndex.SaleAndTransfer
                         If Me.CustomerId > 0 Then .CustomerId = Me.CustomerId
                         If Me.DestinationFacilityId > 0 Then .FacilityId = Me.DestinationFacilityId
                 End Select

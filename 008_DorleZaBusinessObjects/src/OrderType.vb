@@ -1280,6 +1280,9 @@ Public Class OrderType
         SaleAndTransfer = 3
         PackagingTransfer = 4
         SeedPlanting = 5
+        Stock = 11 ' value not given by any caller
+        Purchase = 12 ' value not given by any caller
+        Internal = 13 ' value not given by any caller
     End Enum
 
 #End Region

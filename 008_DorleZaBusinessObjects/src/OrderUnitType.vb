@@ -1140,7 +1140,7 @@ Public Class OrderUnitType
         End Sub
         Public Property ConcurTimeStamp(Optional ByVal arithOperator As String = "=") As Byte()
             Get
-                Return GetFilterValue(Of Byte())(OrderUnitType.TABLE_NAME, FieldNames.ConcurTimeStamp)
+                Return GetFilterValue(Of Byte())(OrderUnitType.TABLE_NAME, FieldNames.ConcurTimeStamp, Nothing)
             End Get
             Set(ByVal value As Byte())
                 SetFilter(OrderUnitType.TABLE_NAME, FieldNames.ConcurTimeStamp, DbType.Binary, value, arithOperator)
@@ -1196,5 +1196,7 @@ Public Class OrderUnitType
         Count = 2
         Pack = 3
         MixCount = 4
+        Box = Pack
+        Pallet = DorleZa.Interfaces.DorleZaConstants.OrderUnitTypeIndex.Pallets
     End Enum
 End Class

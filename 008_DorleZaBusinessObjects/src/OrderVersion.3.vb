@@ -341,7 +341,7 @@ Partial Public Class OrderVersion
         With filterArgs
             .ClearFilterParameters()
             ' The key "=" filters on the record id. A value that CInt cannot convert throws.
-            .Item("=") = CInt(value)
+            .Id("=") = CInt(value)
         End With
         Return RecordExists(filterArgs)
     End Function
@@ -371,7 +371,7 @@ Partial Public Class OrderVersion
             Dim filterArgs As New FilterArguments
             With filterArgs
                 .ClearFilterParameters()
-                .Item("=") = CInt(value)
+                .Id("=") = CInt(value)
             End With
             mrtn = OpenRecordByFilterArguments(filterArgs)
         End If

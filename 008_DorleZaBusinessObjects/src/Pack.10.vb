@@ -341,7 +341,7 @@ Partial Public Class Pack
 
     Public Function ListAsPacksByPackIds(packIds As List(Of Integer)) As List(Of Pack)
         Dim args As New FilterArguments
-        args.PackIds("=") = packIds
+        args.Ids("=") = packIds
         Return ListAsPacks(args)
     End Function
 
@@ -356,7 +356,7 @@ Partial Public Class Pack
         Try
             Dim pv As New vw_LastDespatchPalletForPack(mSysArgs, Nothing)
             Dim args = New vw_LastDespatchPalletForPack.FilterArguments
-            args.PackIds("=") = packId
+            args.PackId("=") = packId
             ' With no matching row, Rows(0) throws. That failure, and a pallet number that
             ' will not open, both return a new unopened Pallet rather than Nothing.
             Dim palletNumber As String = pv.ListAsDataTable(args).Rows(0).NzStr("PalletNumber")

@@ -210,6 +210,33 @@ Partial Public Class Pack
         End Get
     End Property
 
+    ''' <summary>
+    ''' Units in the pack: a box pack holds its unit count in Weight (see CopyPack).
+    ''' </summary>
+    ReadOnly Property Quantity As Decimal
+        Get
+            Return Weight
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Price per unit of the order line the pack was packed to, 0 when there is none.
+    ''' </summary>
+    ReadOnly Property Price As Decimal
+        Get
+            Return PackedOrderLine.PricePerUnit
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The pack type of the pack's product.
+    ''' </summary>
+    ReadOnly Property PackagingTypeId As Integer
+        Get
+            Return Product.PackTypeId
+        End Get
+    End Property
+
 
     ''' <summary>
     ''' This returns only the rows with the earliest TransactionDate for this pack among the given

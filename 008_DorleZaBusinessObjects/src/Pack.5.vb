@@ -621,7 +621,7 @@ PackagingMaterial AS PackagingMaterial_1 ON HandlingUnit.PackagingMaterialId = P
         Dim selectBase = $"SELECT {String.Join(",", selectFields)} FROM Pack "
         ' Each batch holds at most 2000 ids, so no single IN list grows without limit. For
         ' example, 4500 packs give three queries of 2000, 2000 and 500 ids.
-        For Each batch In transPack.InBatches(2000)
+        For Each batch As IEnumerable(Of TransPack) In transPack.InBatches(2000)
             Dim ids = batch.Select(Function(t) t.PackId)
             ' The ids are integers joined straight into the SQL text, for example "WHERE
             ' PackId In (12,15,40)".

@@ -124,7 +124,7 @@ Partial Public Class Pack
                     tPack.PackJobId = CInt(packjob.ID)
                     tPack.DespatchId = -1
                     tPack.Reprint = packjob.Reprint
-                    tPack.Contract = packjob.Packrun.PackrunTypeId = PackrunType.PackRunTypeIndex.Contract
+                    tPack.Contract = packjob.Packrun.PackrunTypeId = DorleZa.Interfaces.Enumerators.PackrunTypeIndex.Contract
                     tPack.BatchId = packjob.Packrun.BatchId
                     tPack.FacilityId = packjob.Packrun.FacilityId
                     tPack.Weight = unitWeight

@@ -127,14 +127,14 @@ Partial Public Class Pack
                 ' The cached packer path reads and writes the counter with direct SQL. The other
                 ' path goes through the Facility and Packer objects. Both leave the counter at the
                 ' old value plus numPacks.
-                If SessionCache.LoadPackerFromCache AndAlso SessionCache.CachedPackerId > 0 Then
-                    If GetNextUniquePackNumber(sysargs, SessionCache.CachedPackerId, nextUniquePackNumber, packerCode, Transaction, numPacks) = False Then
+                If Application.SessionCache.LoadPackerFromCache AndAlso Application.SessionCache.CachedPackerId > 0 Then
+                    If GetNextUniquePackNumber(sysargs, Application.SessionCache.CachedPackerId, nextUniquePackNumber, packerCode, Transaction, numPacks) = False Then
                         Transaction.Rollback()
                         Throw New Exception
                     End If
                     ' On this path the padding width comes from the cached code length, not from
                     ' the length of the code just read.
-                    packCodeLength = SessionCache.PackingCodeLength
+                    packCodeLength = Application.SessionCache.PackingCodeLength
                 Else
                     Dim objFacility As New Facility(sysargs, Transaction)
                     If objFacility.OpenRecord(facilityId).Result <> IMethodResult.MethodResultStatus.Success Then
@@ -379,7 +379,7 @@ Partial Public Class Pack
                     .PackJobId = objPackJob.ID
                     .DespatchId = -1
                     .Reprint = objPackJob.Reprint
-                    .Contract = objPackJob.Packrun.PackrunTypeId = PackrunType.PackrunTypeIndex.Contract
+                    .Contract = objPackJob.Packrun.PackrunTypeId = DorleZa.Interfaces.Enumerators.PackrunTypeIndex.Contract
                     .BatchId = objPackJob.Packrun.BatchId
                     .FacilityId = objPackJob.Packrun.FacilityId
                     .Weight = packWeights
@@ -456,10 +456,10 @@ Partial Public Class Pack
                                             ByRef packNumbers As List(Of String),
                                          ByVal numPacks As Integer,
                                          ByVal packWeights As Decimal,
-                                         ByVal pickRateId As Integer,
-                                         ByVal receiptedDate As Date,
-                                         ByVal pickerId As Integer,
-                                         ByVal packstatus As PackStatus.PackStatusIndex,
+                                         Optional ByVal pickRateId As Integer = 0,
+                                         Optional ByVal receiptedDate As Date = Nothing,
+                                         Optional ByVal pickerId As Integer = 0,
+                                         Optional ByVal packstatus As PackStatus.PackStatusIndex = Nothing,
                                 Optional ByVal MyDbTransaction As System.Data.Common.DbTransaction = Nothing,
                                 Optional ByVal receptAmendment As Boolean = False,
                                 Optional ByVal harvestDate As Date = #12/31/2099#,

@@ -79,9 +79,9 @@ Partial Public Class Pack
         ' The farm rule copies the batch's harvest date and the daily rule uses the pack date. Any
         ' other rule leaves HarvestDate unset.
         Select Case Facility.Packer.BatchCreationRuleId
-          Case BatchCreationRuleIndex.FarmBatchCreationRule
+          Case BatchCreationRule.BatchCreationRuleIndex.FarmBatchCreationRule
           .HarvestDate = .Batch.HarvestDate
-          Case BatchCreationRuleIndex.DailyBatchCreationRule
+          Case BatchCreationRule.BatchCreationRuleIndex.DailyBatchCreationRule
           'for Daily Batch Creation the 'Harvest Date' will be the same as the pack date.
           .HarvestDate = packDate
         End Select
@@ -190,7 +190,7 @@ Partial Public Class Pack
         .DespatchId = -1
         .Reprint = objPackJob.Reprint
         ' Contract is True only when the packrun type is Contract.
-        .Contract = If(objPackJob.Packrun.PackrunTypeId = PackrunType.PackrunTypeIndex.Contract, True, False)
+        .Contract = If(objPackJob.Packrun.PackrunTypeId = DorleZa.Interfaces.Enumerators.PackrunTypeIndex.Contract, True, False)
         .BatchId = objPackJob.Packrun.BatchId
         .FacilityId = objPackJob.Packrun.FacilityId
         ' The default Nothing for a Decimal is 0, so an omitted or non-positive weight falls back
@@ -230,7 +230,7 @@ Partial Public Class Pack
         If PreventPalletOverFilling = True Then
           Dim ptpt As New ProductToPalletType(mSysArgs)
           With ptpt
-            .OpenRecordWithProperties(New ProductToPalletType.FilterArguments With {.ProductId = objPackJob.ProductId, .PalletTypeId = objPackJob.PalletisationPallet.PalletTypeId}, {ProductToPalletType.PPROPS.UnitsPerPallet})
+            .OpenRecordWithProperties(New ProductToPalletType.FilterArguments With {.ProductId = objPackJob.ProductId, .PalletTypeId = objPackJob.PalletisationPallet.PalletTypeId}, {ProductToPalletType.FieldNames.UnitsPerPallet})
             ' The count is of packs already on the pallet, taken before this one is moved. With
             ' UnitsPerPallet 40, the 41st pack is rejected.
             If New Decimal(objPackJob.PalletisationPallet.Packs.Count) >= .UnitsPerPallet Then

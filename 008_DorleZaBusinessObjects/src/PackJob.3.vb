@@ -502,7 +502,7 @@ Partial Public Class PackJob
 
         'Check Id is appropriate for delete
         If value.Equals(0) Then
-            Return New MethodResult(CoreApplication.ReturnReason.DeleteError, "Unable to delete " & ClassNameAsWords & " & record where PackJobID has not been specified.")
+            Return New MethodResult(IMethodResult.MethodResultStatus.DeleteFailed, "Unable to delete " & ClassNameAsWords & " & record where PackJobID has not been specified.")
         End If
 
         Select Case mSysArgs.ClientType

@@ -207,7 +207,7 @@ Public Class PackJobHelper
     ''' </summary>
     Public Shared Function GetActivePackjobIdForDrop(ByVal sysArgs As ISystemArguments, ByVal dropCode As String, ByVal packrunId As Integer, ByRef packJobId As Integer) As IMethodResult
         Try
-            Dim fa As IFilterArguments = New FilterArguments
+            Dim fa As New FilterArguments
             fa.AddParameter("[dbo].[PackJob]", "PackrunID", DbType.Int32, packrunId, "=")
             fa.AddParameter("[dbo].[PrintingStationArea]", "PrintingStationAreaName", DbType.String, dropCode, "=")
 

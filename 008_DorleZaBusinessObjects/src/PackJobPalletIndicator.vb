@@ -25,6 +25,8 @@ Public Class PackJobPalletIndicator
     Private _palletIndicator As PalletIndicator
     Public SkipDbUniquesness As Boolean
     Const ConcurrencyErrorMessage As String = "This record has been modified by another user."
+    Private Const ConcurTimeStampFieldName As String = FieldNames.ConcurTimeStamp
+    Private Const ReturnId As String = "ReturnId"
     ''' <summary>
     ''' ListAsDataTable uses this: the key plus PackJobID shown as [Pack Job], sorted by PackJobID.
     ''' </summary>

@@ -63,6 +63,29 @@ Public Class PackStatus
     Returned = 14
     Proposed = 15
     Issued = 16
+    ' Names the callers use for the statuses above
+    Unknown = Undefined
+    Available = Instore
+    Active = Instore
+    InPallet = Instore
+    Verified = Instore
+    Labelled = Instore
+    Palletised = Instore
+    PartialDispatched = Instore
+    RemovedFromDespatch = Instore
+    Dispatched = Despatched
+    Pooled = Packed
+    AllocatedForDespatch = Allocated
+    JustInwarded = Inbound
+    Received = Inbound
+    AllocatedToDespatch = Allocated
+    AllocatedToPackrun = AllocatedPackrun
+    Transit = InTransit
+    CreditUnDespatch = Returned
+    CreditDespatch = Despatched
+    CreditDeleted = Despatched
+    DespatchedInProgress = 20 'value not given by any caller
+    PackedAndSold = 21 'value not given by any caller
   End Enum
 
   'Name of the field displayed in grids and used in sort clauses

@@ -99,6 +99,10 @@ Public Class PackToSubProduct
         Return ListAs(Of PackToSubProduct)(ParentFilterArguments("ProductId", value, deletedDate))
     End Function
 
+    Public Function RecordCountByProductId(ByVal value As Integer, ByVal deletedDate As DateTime) As Integer
+        Return RecordCount(ParentFilterArguments("ProductId", value, deletedDate))
+    End Function
+
     Protected Overrides Sub mDataTableInit()
         mDataTable = New DataTable
         With mDataTable
@@ -126,6 +130,12 @@ Public Class PackToSubProduct
             End Get
             Set(ByVal value As Integer)
                 SetFilter(TABLE_NAME, "PackId", DbType.Int32, value, arithOperator)
+            End Set
+        End Property
+
+        Public WriteOnly Property PackIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
+            Set(ByVal value As List(Of Integer))
+                SetFilter(TABLE_NAME, "PackId", DbType.Int32, value, arithOperator, "PackIds", "PackIds")
             End Set
         End Property
 

@@ -932,7 +932,7 @@ Public Class PackType
     Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As IMethodResult
         ' Equals(0) matches only a boxed Integer zero.
         If value.Equals(0) Then
-            Return New MethodResult(IMethodResult.MethodResultStatus.RecordNotFound, "Unable to delete " & ClassNameAsWords & " & record where PackTypeId has not been specified.")
+            Return New MethodResult(MethodResultStatus.RecordNotFound, "Unable to delete " & ClassNameAsWords & " & record where PackTypeId has not been specified.")
         End If
 
         Dim iMethodResult As IMethodResult

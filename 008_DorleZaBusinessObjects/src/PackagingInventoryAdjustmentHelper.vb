@@ -12,6 +12,12 @@ Public Class PackagingInventoryAdjustmentHelper
         PackrunPackagingMaterial
         PackType
         DespatchPackagingMaterial
+        ' Names the callers use; the unit-value types above are routed by transType alone
+        Decrement = PalletType
+        BalFwd = PalletType
+        InputIncrement = HandlingUnit
+        PutOut = PackType
+        GoodsReceipt = InwardPackagingMaterial
     End Enum
 
     ''' <summary>

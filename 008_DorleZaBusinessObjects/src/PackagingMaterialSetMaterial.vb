@@ -42,6 +42,7 @@ Public Class PackagingMaterialSetMaterial
 	Public SkipDbUniquesness As Boolean
 
 	Private Const ConcurrencyErrorMessage As String = "This record has been modified by another user."
+	Private Const ConcurTimeStampFieldName As String = FieldNames.ConcurTimeStamp
 
 #End Region
 

@@ -1377,7 +1377,7 @@ Public Class Packer
         End If
         ' The registry is read on every validation, so a change to the configured packing code
         ' length applies to the next save without reloading this object.
-        Dim reg As Registry = Registry.AppReg(mSysArgs)
+        Dim reg As DorleZa.RegistryWrappers.AppRegistryWraper = Registry.AppReg(mSysArgs)
         Dim packingCodeLength As Integer = reg.PackingCodeLength
         If String.IsNullOrEmpty(PackerPackingCode) Then
             ValidateRecord.Add(New ValidateRecordResult(FieldNames.PackerPackingCode, "Packing Code must be specified."))

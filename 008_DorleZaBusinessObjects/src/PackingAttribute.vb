@@ -416,7 +416,7 @@ Imports DorleZa.Models
     ''' </summary>
     Public Overrides Property RecordData() As System.Collections.Generic.Dictionary(Of Object, Object)
         Get
-            Return mDataRow.DataRowToRecordData()
+            Return Torvovia.Core.Data.DataRowToRecordData(mDataRow)
         End Get
         Set(ByVal value As System.Collections.Generic.Dictionary(Of Object, Object))
             ' This handles clone and complete data loading and checking RecordIsDeleted etc'
@@ -426,7 +426,7 @@ Imports DorleZa.Models
             End If
 
             ' Make changes to datarow
-            value.RecordDataToDataRow(mDataRow)
+            Torvovia.Core.Data.RecordDataToDataRow(value, mDataRow)
             OldId = Me.ID
             mbIsNew = CInt(mDataRow("PackingAttributeId")) = 0
             Me.RecordIsDeleted = Me.DeletedDate <> Torvovia.Interfaces.Constants.EmptyDateValue

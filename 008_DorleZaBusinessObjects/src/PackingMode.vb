@@ -310,7 +310,7 @@ Public Class PackingMode
 
     Public Overrides Function SaveRecord(ByVal broadCastEvents As Boolean) As IMethodResult
         Dim saveMethodResult As New MethodResult
-        Dim audit As zalbeRexAction
+        Dim audit As IObjectEvents.zalbeRexAction
 
         If mbIsNew Then
             audit = IObjectEvents.zalbeRexAction.rAdd
@@ -1223,5 +1223,7 @@ Public Class PackingMode
         Undefined = 0
         Palletised = 1
         Unpalletised = 2
+        PalletPacking = Palletised
+        StandardPacking = Unpalletised
     End Enum
 End Class

@@ -100,16 +100,15 @@ Public Class PackjobPalletiseHelper
                                 errMsg,
                                 pack,
                                 If(Application.SessionCache.PalletsCreatedInPackedStatus, PackStatus.PackStatusIndex.Packed, PackStatus.PackStatusIndex.Available),
-                                PackingMode:=PackingMode.PackingModeIndex.Palletised,
+                                packMode:=PackingMode.PackingModeIndex.Palletised,
                                 printingStationAreaId:=printingStationAreaId,
-                                unitWeight:=If(packWeight > 0, packWeight, packJob.Product.Weight))
+                                packWeight:=If(packWeight > 0, packWeight, packJob.Product.Weight))
             If mr.Result <> MethodResultStatus.Success Then Throw New Exception(mr.ErrorMessage)
 
             'move the pack onto the pallet
-            mr = New Pallet(sysArgs).MovePackToPallet(Pallet:=packJob.Pallet.LookupField,
-                                                      pack:=pack.LookupField,
-                                                      errMsg:=errMsg,
-                                                      transType:=TransTypeIndex.PalletisePack)
+            mr = New Pallet(sysArgs).MovePackToPallet(nPalletNumber:=packJob.Pallet.LookupField,
+                                                      nPackNumber:=pack.LookupField,
+                                                      errMsg:=errMsg)
             If mr.Result <> MethodResultStatus.Success Then Throw New Exception(String.Format("Error moving pack to pallet: {0}", mr.ErrorMessage))
 
             ' Reloading the pallet makes the pack count and indicators read below include the

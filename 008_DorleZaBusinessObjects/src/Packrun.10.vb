@@ -222,9 +222,9 @@ Partial Public Class Packrun
             Next
         End If
 
-        Dim advancedListDllvwPackrunGraderCodes As New DataObjects.vw_PackrunGraderCodes(mSysArgs)
+        Dim advancedListDllvwPackrunGraderCodes As New vw_PackrunGraderCodes(mSysArgs, Nothing)
 
-        Dim advancedListDllvwPackrunGraderCodesfieldnamesMap = advancedListDllvwPackrunGraderCodes.GetFieldnameLookupDictionary("Grader", "GraderId")
+        Dim advancedListDllvwPackrunGraderCodesfieldnamesMap = advancedListDllvwPackrunGraderCodes.GetFieldnameLookupDictionary({"Grader", "GraderId"})
 
         Dim advancedListDllvwPackrunGraderCodesKeyfieldNamesMap = advancedListDllvwPackrunGraderCodes.GetKeyFieldnameMap("ID")
 
@@ -236,9 +236,9 @@ Partial Public Class Packrun
         ' only when packrun invoicing is enabled.
         If Registry.AppReg(mSysArgs).UsePackrunInvoicing Then
 
-            Dim allowedChargeTypes As New DataObjects.vw_PackrunChargeTypes(mSysArgs)
+            Dim allowedChargeTypes As New vw_PackrunChargeTypes(mSysArgs, Nothing)
 
-            Dim allowedChargeTypesfieldnamesMap = allowedChargeTypes.GetFieldnameLookupDictionary("Charge Type")
+            Dim allowedChargeTypesfieldnamesMap = allowedChargeTypes.GetFieldnameLookupDictionary({"Charge Type"})
 
             Dim allowedChargeTypesKeyfieldNamesMap = allowedChargeTypes.GetKeyFieldnameMap("ID")
 
@@ -280,10 +280,10 @@ Partial Public Class Packrun
         End If
 
         If useFirstFcn Then
-            dt = New vw_RunPackoutReportV2(mSysArgs).ListAsDataTable(rprArgs, False)
+            dt = New vw_RunPackoutReportV2(mSysArgs, Nothing).ListAsDataTable(rprArgs, False)
         Else
             ' The V1 view takes an extra argument of 0 that the V2 call does not.
-            dt = New vw_RunPackoutReport(mSysArgs).ListAsDataTable(rprArgs, False, 0)
+            dt = New vw_RunPackoutReport(mSysArgs, Nothing).ListAsDataTable(rprArgs, False, 0)
         End If
 
         Return dt
@@ -295,7 +295,7 @@ Partial Public Class Packrun
         Dim args As New vw_RunPackoutTipped.FilterArguments()
         args.PackrunId("=") = packrunId
 
-        dt = New vw_RunPackoutTipped(mSysArgs).ListAsDataTable(args)
+        dt = New vw_RunPackoutTipped(mSysArgs, Nothing).ListAsDataTable(args)
 
         Return dt
     End Function

@@ -104,6 +104,10 @@ Partial Public Class Packrun
 		Return String.Join(",", PackrunToGraders.Select(Function(p) p.Grader.GraderCode))
 	End Function
 
+	Public Function GetGraderIds() As List(Of Integer)
+		Return PackrunToGraders.Select(Function(p) p.GraderId).ToList
+	End Function
+
 	Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
 		Dim validateRetValue As New List(Of IValidateRecordResult)
 		If PlantingId = 0 Then validateRetValue.Add(New ValidateRecordResult("PlantingId", "Planting must be specified."))
@@ -138,7 +142,7 @@ Partial Public Class Packrun
 				If (Batch.Planting.VarietyId <> packJobProduct.VarietyId) Then validateRetValue.Add(New ValidateRecordResult("BatchId", "Cannot change batch to a variety that does not match packjobs."))
 			End If
 		End If
-		If (RegradePackrunId < 0 AndAlso PackrunTypeId = PackrunType.PackrunTypeIndex.Regrade) Then
+		If (RegradePackrunId < 0 AndAlso PackrunTypeId = DorleZa.Interfaces.Enumerators.PackrunTypeIndex.Regrade) Then
 			validateRetValue.Add(New ValidateRecordResult("RegradePackrunId", "Regrade packrun must be specified."))
 		End If
 		' Only a positive regrade id is checked against this run's batch. Zero is reported
@@ -162,7 +166,7 @@ Partial Public Class Packrun
 		If (Not Me.IsNew AndAlso BatchId = 0) OrElse (Not exceptions.Contains(PackrunTypeId) AndAlso BatchId = 0) Then
 			validateRetValue.Add(New ValidateRecordResult("BatchId", "Batch must be specified."))
 		End If
-		If (PackrunTypeId = PackrunType.PackrunTypeIndex.ReturnedToSupplier And OrderId <= 0) Then
+		If (PackrunTypeId = DorleZa.Interfaces.Enumerators.PackrunTypeIndex.ReturnedToSupplier And OrderId <= 0) Then
 			validateRetValue.Add(New ValidateRecordResult("OrderId", "Order must be set for Return To Supplier run."))
 		End If
 		Dim reg As AppRegistryWraper = Registry.AppReg(mSysArgs)

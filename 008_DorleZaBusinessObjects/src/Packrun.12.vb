@@ -489,11 +489,11 @@ WHERE PackrunId = @PackrunId"
             ' An unlisted piece rate type leaves the result at 0. Each case sums a single
             ' column over the filtered rows.
             Select Case pieceRateTypeId
-                Case PieceRateTypeIndex.FruitPerPack ' 2
+                Case LabourPieceRateType.LabourPieceRateTypeIndex.Count ' 2
                     result = view.ToTable.AsEnumerable.Sum(Function(row) row.NzDec("FruitPerPack"))
-                Case PieceRateTypeIndex.Kilograms ' 1
+                Case LabourPieceRateType.LabourPieceRateTypeIndex.Kg ' 1
                     result = view.ToTable.AsEnumerable.Sum(Function(row) row.NzDec("PackedWeight"))
-                Case PieceRateTypeIndex.Packs ' 3
+                Case LabourPieceRateType.LabourPieceRateTypeIndex.Pack ' 3
                     result = view.ToTable.AsEnumerable.Sum(Function(row) row.NzDec("PackedQuantity"))
             End Select
             Return result

@@ -208,7 +208,7 @@ Partial Public Class Packrun
 					End If
 
 					''============
-					For Each packrunChargeTypeId In packrunChargeTypeIds
+					For Each packrunChargeTypeId As Integer In packrunChargeTypeIds
 						'	Add a packrun charge type link to the packrun			
 						Dim ptcp As New PackrunToPackrunChargeType(mSysArgs, tran)
 						ptcp.AddNew()

@@ -11,7 +11,7 @@ Public Class PackrunHelper
     Public Shared Function PackrunHasGeneratedInventory(sysArgs As ISystemArguments, packrunId As Int32) As Boolean
         Return RadQueryBuilderUtils.BuildQuery(New Pack(sysArgs)) _
             .Count(Of Pack)("PackID", "CountOfPacks") _
-            .InnerJoin(Of Pack, PackJob)() _
+            .InnerJoin(Of Pack)(New PackJob(sysArgs)) _
             .ExecuteScaler(Of Int32)(New PackJob.FilterArguments With {.PackrunId = packrunId}) > 0
     End Function
 
@@ -24,8 +24,8 @@ Public Class PackrunHelper
         Dim palletFargs As New Pallet.FilterArguments With {.PalletStatusId = PalletStatus.PalletStatusIndex.Tipped}
         packrunFargs.MergeFilterArgs(palletFargs)
         Return RadQueryBuilderUtils.BuildQuery(New Pallet(sysArgs, tran)) _
-            .Count(Of Pallet)(Pallet.ColumnNames.PalletId, "CountOfPallet") _
-            .InnerJoin(Of Pallet, Packrun)(Packrun.ColumnNames.PackrunId, Packrun.ColumnNames.TippedPackrunId) _
+            .Count(Of Pallet)(Pallet.FieldNames.PalletId, "CountOfPallet") _
+            .InnerJoin(Of Pallet)(New Packrun(sysArgs, tran), Packrun.FieldNames.PackrunId, Pallet.FieldNames.TippedPackrunId) _
             .ExecuteScaler(Of Int32)(packrunFargs)
     End Function
     Public Shared Function GetAllocatedCount(sysArgs As ISystemArguments, tran As DbTransaction, packrunId As Int32) As Int32
@@ -33,8 +33,8 @@ Public Class PackrunHelper
         Dim palletFargs As New Pallet.FilterArguments With {.PalletStatusId = PalletStatus.PalletStatusIndex.Allocated}
         packrunFargs.MergeFilterArgs(palletFargs)
         Return RadQueryBuilderUtils.BuildQuery(New Pallet(sysArgs, tran)) _
-            .Count(Of Pallet)(Pallet.ColumnNames.PalletId, "CountOfPallet") _
-            .InnerJoin(Of Pallet, Packrun)(Packrun.ColumnNames.PackrunId, Packrun.ColumnNames.AllocatedPackrunId) _
+            .Count(Of Pallet)(Pallet.FieldNames.PalletId, "CountOfPallet") _
+            .InnerJoin(Of Pallet)(New Packrun(sysArgs, tran), Packrun.FieldNames.PackrunId, Pallet.FieldNames.AllocatedPackrunId) _
             .ExecuteScaler(Of Int32)(packrunFargs)
     End Function
 
@@ -66,8 +66,8 @@ Public Class PackrunHelper
         ' Grouping the single FairTrade column gives at most one row per distinct value. {True}
         ' gives True, {True, False} gives False, and a packrun with no packs gives False.
         Dim fields = RadQueryBuilderUtils.BuildQuery(New Pack(sysArgs, tran)) _
-                        .Select(Of Pack)(New String() {Pack.ColumnNames.FairTrade}) _
-                        .InnerJoin(Of Pack, PackJob)() _
+                        .Select(Of Pack)(New String() {Pack.FieldNames.FairTrade}) _
+                        .InnerJoin(Of Pack)(New PackJob(sysArgs, tran)) _
                         .GroupAll()
 
         Dim distinctLst = fields.ExecuteToList(Of Boolean)(False, New PackJob.FilterArguments With {.PackrunId = packrunId})
@@ -85,7 +85,7 @@ Public Class PackrunHelper
     ''' </summary>
     Public Shared Function IsPalletFairTrade(sysArgs As ISystemArguments, tran As DbTransaction, palletIds As IEnumerable(Of Int32)) As Boolean
         Dim fields = RadQueryBuilderUtils.BuildQuery(New Pack(sysArgs, tran)) _
-                        .Select(Of Pack)(New String() {Pack.ColumnNames.FairTrade}) _
+                        .Select(Of Pack)(New String() {Pack.FieldNames.FairTrade}) _
                         .GroupAll()
 
         Dim fargs As New Pack.FilterArguments
@@ -107,8 +107,8 @@ Public Class PackrunHelper
     Public Shared Function IsTippedOrAllocatedFairTrade(sysArgs As ISystemArguments, tran As DbTransaction, packrunId As Int32, Optional ByRef hasTippedOrAllocated As Boolean = False) As Boolean
 
         Dim fields = RadQueryBuilderUtils.BuildQuery(New Pack(sysArgs, tran)) _
-                        .Select(Of Pack)(New String() {Pack.ColumnNames.FairTrade}) _
-                        .InnerJoin(Of Pack, Pallet)() _
+                        .Select(Of Pack)(New String() {Pack.FieldNames.FairTrade}) _
+                        .InnerJoin(Of Pack)(New Pallet(sysArgs, tran)) _
                         .GroupAll()
 
         ' A pallet both tipped and allocated to this packrun is counted in both lists; that does

@@ -54,7 +54,7 @@ Public Class PackrunInvoiceCreator
                 ' existing line, so leftover lines would double the totals.
                 With _throughputLine
                     .EnforceDelete = True
-                    result = .DeleteRecordsByPackrunInvoicePeriodId(PackrunInvoicePeriodId)
+                    result = .DeleteRecordsByPackrunInvoicePeriodId(PackrunInvoicePeriodId, False, True)
                     If result.Result <> IMethodResult.MethodResultStatus.Success_OK Then
                         result.ErrorMessage = $"Error deleting existing invoice throughput line(s) : {result.ErrorMessage}"
                         Throw New Exception()
@@ -62,7 +62,7 @@ Public Class PackrunInvoiceCreator
                 End With
                 With _packagingLine
                     .EnforceDelete = True
-                    result = .DeleteRecordsByPackrunInvoicePeriodId(PackrunInvoicePeriodId)
+                    result = .DeleteRecordsByPackrunInvoicePeriodId(PackrunInvoicePeriodId, False, True)
                     If result.Result <> IMethodResult.MethodResultStatus.Success_OK Then
                         result.ErrorMessage = $"Error deleting existing invoice packaging line(s) : {result.ErrorMessage}"
                         Throw New Exception()
@@ -160,7 +160,7 @@ Public Class PackrunInvoiceCreator
 
     Private Function CreateThroughputLines(dbTransaction As DbTransaction) As IMethodResult
         Dim tpArgs As vw_PackrunInvoiceThroughput.FilterArguments = GetThroughputLineArgs()
-        Dim tpData As DataTable = New vw_PackrunInvoiceThroughput(_sysArgs, dbTransaction).FetchDataForInvoicing(tpArgs)
+        Dim tpData As DataTable = New vw_PackrunInvoiceThroughput(_sysArgs, dbTransaction).FetchDataForInvoicing(tpArgs, True)
         If _createThroughputComponentRecords Then _throughputComponentData = New ThroughputTypeComponentRate(_sysArgs, dbTransaction).FetchDataForInvoicing()
         ' Rows with a zero rate produce neither a line nor component records.
         For Each row As DataRow In tpData.AsEnumerable.Where(Function(x) x.NzDec("Rate") <> 0)

@@ -120,6 +120,10 @@ Public Class PackrunOperationalCost
         Return ListAs(Of PackrunOperationalCost)(ParentFilterArguments("SundryCostTypeId", value, deletedDate))
     End Function
 
+    Public Function ListAsPackrunOperationalCostsByPackrunId(ByVal value As Integer, ByVal deletedDate As DateTime) As List(Of PackrunOperationalCost)
+        Return ListAs(Of PackrunOperationalCost)(ParentFilterArguments("PackrunId", value, deletedDate))
+    End Function
+
     Public Function RecordCountBySundryCostTypeId(ByVal value As Integer, ByVal deletedDate As DateTime) As Integer
         Return RecordCount(ParentFilterArguments("SundryCostTypeId", value, deletedDate))
     End Function

@@ -432,7 +432,7 @@ Public Class PackrunScaleRecord
                 ' Zero rows means the WHERE clause matched nothing: on update, either the OldId
                 ' row is gone or its ConcurTimeStamp no longer matches. ReOpenRequired tells the
                 ' caller to reload before trying again, and the row keeps its pending changes.
-                If mData.ExecuteNonQuery(mSysArgs, mDbTransaction, myDbCommand) = 0 Then
+                If Torvovia.Core.Data.ExecuteNonQuery(mSysArgs, mDbTransaction, myDbCommand) = 0 Then
                     ReOpenRequired = True
                     Return New MethodResult(IMethodResult.MethodResultStatus.Failed)
                 Else
@@ -699,7 +699,7 @@ Public Class PackrunScaleRecord
                                 .ClearFilterParameters()
                                 .Id("=") = CInt(value)
                                 Using myDbCommand As DbCommand = CreateDeleteDbCommand(filterArgs)
-                                    mData.ExecuteNonQuery(mSysArgs, mDbTransaction, myDbCommand)
+                                    Torvovia.Core.Data.ExecuteNonQuery(mSysArgs, mDbTransaction, myDbCommand)
                                 End Using
 
                             End With
@@ -872,7 +872,7 @@ Public Class PackrunScaleRecord
                 End Select
                 Dim columns As String = Data.CreateWhereFromArrayList(filterArgs)
                 Using myDbCommand As DbCommand = Data.CreateCommand(mDb, mDbTransaction, filterArgs, sql, columns, orderBy, groupBy)
-                    Return mData.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
+                    Return Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
                 End Using
         End Select
     End Function

@@ -1294,6 +1294,8 @@ Public Overrides Property ConcurTimeStamp() As Byte()
         Current = 1
         Completed = 2
         Pending = 3
+        InProgress = Current
+        Open = Current
     End Enum
 
 #End Region

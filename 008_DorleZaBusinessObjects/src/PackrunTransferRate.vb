@@ -1424,7 +1424,7 @@ Imports System.ComponentModel.DataAnnotations
         ''' <value>The exact ConcurTimeStamp value to be assigned to the search parameter.</value>
         Public Property ConcurTimeStamp(Optional arithOperator As String = "=") As Byte()
             Get
-                Return GetFilterValue(Of Byte())(TABLE_NAME, FieldNames.ConcurTimeStamp)
+                Return GetFilterValue(Of Byte())(TABLE_NAME, FieldNames.ConcurTimeStamp, Nothing)
             End Get
             Set(value As Byte())
                 SetFilter(TABLE_NAME, FieldNames.ConcurTimeStamp, DbType.Binary, value, arithOperator)

@@ -21,6 +21,7 @@ Public Class PackrunType
     Public Const DISPLAY_FIELDNAME As String = "PackrunTypeDescription"
     Public Const ClassNameToText As String = "Packrun Type"
     Public Const TABLE_NAME As String = "[dbo].[PackrunType]"
+    Public Const ContractPacking As Integer = DorleZa.Interfaces.Enumerators.PackrunTypeIndex.Contract
     Public SkipDbUniquesness As Boolean
     Private Const ConcurrencyErrorMessage As String = "This record has been modified by another user."
     Private Const LIST_SQL As String = "SELECT PackrunTypeID, PackrunTypeDescription As [Packrun Type Description] FROM [dbo].[PackrunType]"

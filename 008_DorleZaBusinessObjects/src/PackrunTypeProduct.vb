@@ -21,6 +21,8 @@ Public Class PackrunTypeProduct
         Inwards_Product = 1
         Outwards_Product = 2
         Both = 3
+        Inwards = Inwards_Product
+        Outwards = Outwards_Product
     End Enum
 
 

@@ -13,7 +13,7 @@ Partial Public Class Pallet
     ''' and usedPalletNumber are set only on success. A transaction passed in by the caller is never
     ''' committed or rolled back here.
     ''' </summary>
-    Public Function CreateNewPallet(nPalletTypeID As Integer, ByRef errmsg As String, ByRef nPalletId As Integer, palletStatus As PalletStatus.PalletStatusIndex, Optional receiptId As Integer = -1, Optional MyDbTransaction As DbTransaction = Nothing, Optional facilityId As Integer = -1, Optional deviceName As String = "", Optional palletNumber As String = "", Optional ByRef usedPalletNumber As String = "", Optional alternatePalletNumber As String = "", Optional sourcePalletId As Integer = -1, Optional externalPalletNumber As String = "", Optional isUnReturn As Boolean = False) As Boolean
+    Public Function CreateNewPallet(nPalletTypeID As Integer, ByRef errmsg As String, ByRef nPalletId As Integer, Optional palletStatus As PalletStatus.PalletStatusIndex = PalletStatus.PalletStatusIndex.Instore, Optional receiptId As Integer = -1, Optional MyDbTransaction As DbTransaction = Nothing, Optional facilityId As Integer = -1, Optional deviceName As String = "", Optional palletNumber As String = "", Optional ByRef usedPalletNumber As String = "", Optional alternatePalletNumber As String = "", Optional sourcePalletId As Integer = -1, Optional externalPalletNumber As String = "", Optional isUnReturn As Boolean = False) As Boolean
         Dim numberSaved As Boolean = False
         Dim transManager As TransactionManager
         Dim header As TransHeader

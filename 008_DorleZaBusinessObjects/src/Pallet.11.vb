@@ -40,11 +40,7 @@ Partial Public Class Pallet
             'Fill data table.
             Dim dataTable As New DataTable
             dataTable.AddColumn(Of Integer)("PalletId", -1)
-            palletIds.ForEach(Sub(currentPalletId)
-                                  dataTable.AddRow(Function(row)
-                                                       row.Field(Of Integer)("PalletId") = currentPalletId
-                                                   End Function)
-                              End Sub)
+            palletIds.ForEach(Sub(currentPalletId) dataTable.Rows.Add(currentPalletId))
             palletIdsParameter.Value = dataTable
 
             sqlCommand.CommandType = CommandType.StoredProcedure

@@ -42,7 +42,7 @@ Partial Public Class Pallet
         ' These checks sit outside the Try, so a blocked customer or a credited or debited
         ' pallet raises an exception to the caller instead of returning False with errmsg set.
         Dim orderDespatch = New Despatch(mSysArgs, trans)
-        If orderDespatch.IsOrderCustomerBlocked(nDespatchId) Then
+        If orderDespatch.IsOrderCustomerBlocked({nDespatchId}) Then
             Throw New Exception("This customer has been set to Blocked and no further orders can be placed until this block is removed.")
         End If
 
@@ -257,7 +257,7 @@ Partial Public Class Pallet
                 If loggingDispatch Then LogAutoTransferMessage(thisPallet.LookupField + " Pallets created in packed status", True, MethodBase.GetCurrentMethod().Name)
                 ' An undespatch needs the pallet in Despatched or Transit status. Pack_Sell
                 ' and Pack_Prod_Transfer orders skip this check.
-                If nTransTypeId = TransTypeIndex.UndespatchPallet AndAlso thisPallet.PalletStatusId <> PalletStatuses.Despatched AndAlso thisPallet.PalletStatusId <> PalletStatuses.Transit AndAlso nOrderTypeId <> OrderTypeIndex.Pack_Sell AndAlso nOrderTypeId <> OrderTypeIndex.Pack_Prod_Transfer Then
+                If nTransTypeId = TransTypeIndex.UndespatchPallet AndAlso thisPallet.PalletStatusId <> PalletStatus.PalletStatusIndex.Despatched AndAlso thisPallet.PalletStatusId <> PalletStatus.PalletStatusIndex.InTransit AndAlso nOrderTypeId <> OrderTypeIndex.Pack_Sell AndAlso nOrderTypeId <> OrderTypeIndex.Pack_Prod_Transfer Then
                     Throw New Exception(String.Format("Cannot undespatch Pallet {0}: Pallet must be despatched", thisPallet.LookupField))
                 End If
             End If
@@ -285,22 +285,22 @@ Partial Public Class Pallet
                                                           Order By pa.CreatedDateTime Descending).FirstOrDefault
 
                         If fmpDespatchAllocatePallets Is Nothing Then
-                            .PalletStatusId = PalletStatuses.Packed
+                            .PalletStatusId = PalletStatus.PalletStatusIndex.Packed
                         Else
                             ' With EnableDespatchingFromSameOrder, an allocation to any
                             ' despatch of the same order counts as a match. Without it, only
                             ' this despatch does.
                             If Registry.AppReg(mSysArgs, jimTrans).EnableDespatchingFromSameOrder Then
                                 If fmpDespatchAllocatePallets.Despatch.OrderId = theDespatch.OrderId Then
-                                    .PalletStatusId = PalletStatuses.DespatchedInProgress
+                                    .PalletStatusId = PalletStatus.PalletStatusIndex.DespatchedInProgress
                                 Else
-                                    .PalletStatusId = PalletStatuses.Packed
+                                    .PalletStatusId = PalletStatus.PalletStatusIndex.Packed
                                 End If
                             Else
                                 If fmpDespatchAllocatePallets.DespatchId = nDespatchId Then
-                                    .PalletStatusId = PalletStatuses.DespatchedInProgress
+                                    .PalletStatusId = PalletStatus.PalletStatusIndex.DespatchedInProgress
                                 Else
-                                    .PalletStatusId = PalletStatuses.Packed
+                                    .PalletStatusId = PalletStatus.PalletStatusIndex.Packed
                                 End If
                             End If
                         End If
@@ -313,35 +313,35 @@ Partial Public Class Pallet
                         Select Case theDespatch.Order.OrderTypeId
                             Case OrderTypeIndex.Pallet_Sell
                                 .FacilityId = -1
-                                .PalletStatusId = PalletStatuses.Despatched
+                                .PalletStatusId = PalletStatus.PalletStatusIndex.Despatched
                                 .CustomerId = theDespatch.Order.CustomerId
                             Case OrderTypeIndex.Pack_Sell
                                 .CustomerId = -1
                                 If enableTransactionStatus Then
-                                    .PalletStatusId = PalletStatuses.Transit
+                                    .PalletStatusId = PalletStatus.PalletStatusIndex.InTransit
                                     .FacilityId = thisPallet.FacilityId
                                 Else
                                     .FacilityId = theDespatch.Order.FacilityId
                                     .PalletStatusId = thisPallet.PalletStatusId
-                                    If .PalletStatusId = PalletStatuses.DespatchedInProgress Then
-                                        .PalletStatusId = PalletStatuses.Packed
+                                    If .PalletStatusId = PalletStatus.PalletStatusIndex.DespatchedInProgress Then
+                                        .PalletStatusId = PalletStatus.PalletStatusIndex.Packed
                                     End If
                                 End If
                             Case OrderTypeIndex.Pack_Prod_Transfer
                                 .CustomerId = -1
                                 If enableTransactionStatus Then
-                                    .PalletStatusId = PalletStatuses.Transit
+                                    .PalletStatusId = PalletStatus.PalletStatusIndex.InTransit
                                     .FacilityId = thisPallet.FacilityId
                                 Else
                                     .FacilityId = theDespatch.Order.FacilityId
                                     .PalletStatusId = thisPallet.PalletStatusId
-                                    If .PalletStatusId = PalletStatuses.DespatchedInProgress Then
-                                        .PalletStatusId = PalletStatuses.Packed
+                                    If .PalletStatusId = PalletStatus.PalletStatusIndex.DespatchedInProgress Then
+                                        .PalletStatusId = PalletStatus.PalletStatusIndex.Packed
                                     End If
                                 End If
                             Case OrderTypeIndex.Pallet_Return
                                 .FacilityId = -1
-                                .PalletStatusId = PalletStatuses.Despatched
+                                .PalletStatusId = PalletStatus.PalletStatusIndex.Despatched
                                 .CustomerId = -1
                         End Select
                         If loggingDispatch AndAlso (.FacilityId < 1 Or thisPallet.PalletStatusId < 1) Then LogAutoTransferMessage(thisPallet.LookupField + " Faci: " & .FacilityId & " PStat: " & thisPallet.PalletStatusId, False, MethodBase.GetCurrentMethod().Name)
@@ -404,11 +404,11 @@ Partial Public Class Pallet
                     ' processing is skipped, Packed.
                     If nTransTypeId = TransTypeIndex.UndespatchPallet Then
                         If Not processPalletDispatch Then
-                            .PackStatusId = PackStatuses.Packed
-                        ElseIf tpa.PalletStatusId = PalletStatuses.DespatchedInProgress Then
-                            .PackStatusId = PackStatuses.DespatchedInProgress
+                            .PackStatusId = PackStatus.PackStatusIndex.Packed
+                        ElseIf tpa.PalletStatusId = PalletStatus.PalletStatusIndex.DespatchedInProgress Then
+                            .PackStatusId = PackStatus.PackStatusIndex.DespatchedInProgress
                         Else
-                            .PackStatusId = PackStatuses.Packed
+                            .PackStatusId = PackStatus.PackStatusIndex.Packed
                         End If
                         .FacilityId = theDespatch.SourceFacilityId
                     Else
@@ -434,32 +434,32 @@ Partial Public Class Pallet
                         End If
                         Select Case theDespatch.Order.OrderTypeId
                             Case OrderTypeIndex.Pallet_Sell
-                                .PackStatusId = PackStatuses.Despatched
+                                .PackStatusId = PackStatus.PackStatusIndex.Despatched
                                 .FacilityId = -1
                                 .CustomerId = theDespatch.Order.CustomerId
 
                             Case OrderTypeIndex.Pack_Sell
                                 .CustomerId = -1
                                 If enableTransactionStatus Then
-                                    .PackStatusId = PackStatuses.Transit
+                                    .PackStatusId = PackStatus.PackStatusIndex.Transit
                                     .FacilityId = fmp.FacilityId
                                 Else
                                     ' Unlike the pallet, a pack moved without transit status
                                     ' is always set to Packed, not left at its current status.
                                     .FacilityId = theDespatch.Order.FacilityId
-                                    .PackStatusId = PackStatuses.Packed
+                                    .PackStatusId = PackStatus.PackStatusIndex.Packed
                                 End If
                             Case OrderTypeIndex.Pack_Prod_Transfer
                                 .CustomerId = -1
                                 If enableTransactionStatus Then
-                                    .PackStatusId = PackStatuses.Transit
+                                    .PackStatusId = PackStatus.PackStatusIndex.Transit
                                     .FacilityId = fmp.FacilityId
                                 Else
                                     .FacilityId = theDespatch.Order.FacilityId
-                                    .PackStatusId = PackStatuses.Packed
+                                    .PackStatusId = PackStatus.PackStatusIndex.Packed
                                 End If
                             Case OrderTypeIndex.Pallet_Return
-                                .PackStatusId = PackStatuses.Despatched
+                                .PackStatusId = PackStatus.PackStatusIndex.Despatched
                                 .FacilityId = -1
                                 .CustomerId = -1
                         End Select

@@ -88,8 +88,8 @@ Partial Public Class Pallet
         Get
             Dim oPacks As List(Of Pack)
 
-            If Registry.AppReg(mSysArgs, mDbTransaction).UsePackCaching = True AndAlso PalletPacksCache.CachingEnabled AndAlso PalletPacksCache.IsPalletCached(CInt(ID)) Then
-                oPacks = PalletPacksCache.GetPacksForPallet(CInt(ID))
+            If Registry.AppReg(mSysArgs, mDbTransaction).UsePackCaching = True AndAlso Globals.PalletPacksCache.CachingEnabled AndAlso Globals.PalletPacksCache.IsPalletCached(CInt(ID)) Then
+                oPacks = Globals.PalletPacksCache.GetPacksForPallet(CInt(ID))
 
                 ' Cached packs may have been loaded under another transaction, so each is
                 ' pointed at this object's transaction before it is returned.
@@ -109,8 +109,8 @@ Partial Public Class Pallet
 
                 ' The cache is filled whenever caching is enabled, even when the registry
                 ' turns off reading from it.
-                If PalletPacksCache.CachingEnabled Then
-                    PalletPacksCache.CachePallet(CInt(ID), oPacks)
+                If Globals.PalletPacksCache.CachingEnabled Then
+                    Globals.PalletPacksCache.CachePallet(CInt(ID), oPacks)
                 End If
             End If
 
@@ -264,7 +264,7 @@ Partial Public Class Pallet
                     tp = th.CreateTransPallet()
                     tp.PalletId = CInt(APallet.ID)
                     tp.LookupField = APallet.LookupField
-                    tp.PalletStatusId = CInt(PalletStatus.PalletStatusIndex.Verified)
+                    tp.PalletStatusId = CInt(PalletStatus.PalletStatusIndex.Instore)
                     tp.PalletTypeId = APallet.PalletTypeId
                     tp.DespatchId = -1
                     tp.InwardsReceiptId = APallet.InwardsReceiptId

@@ -44,7 +44,7 @@ Partial Public Class Pallet
 
                     ' A single pallet or pack that is not Tipped throws and aborts the whole list,
                     ' because nothing is committed before the Commit at the end.
-                    If palletStatusId <> PalletStatus.PalletStatuses.Tipped Then
+                    If palletStatusId <> PalletStatus.PalletStatusIndex.Tipped Then
                         Throw New Exception(String.Format("Pallet {0} must be tipped to be untipped.", palletNumber))
                     End If
 
@@ -55,9 +55,9 @@ Partial Public Class Pallet
                         ' A pallet still allocated to a packrun goes back to Allocated. Otherwise
                         ' it returns to Packed.
                         If allocatedPackrunId > 0 Then
-                            .PalletStatusId = PalletStatus.PalletStatuses.Allocated
+                            .PalletStatusId = PalletStatus.PalletStatusIndex.Allocated
                         Else
-                            .PalletStatusId = PalletStatus.PalletStatuses.Packed
+                            .PalletStatusId = PalletStatus.PalletStatusIndex.Packed
                         End If
                         .PalletTypeId = palletTypeId
                         .InwardsReceiptId = inwardsReceiptId
@@ -93,7 +93,7 @@ Partial Public Class Pallet
                             Dim reprint As Boolean = packrow("Reprint")
                             Dim contract As Boolean = packrow("Contract")
 
-                            If packStatusId <> Pack.PackStatuses.Tipped Then
+                            If packStatusId <> PackStatus.PackStatusIndex.Tipped Then
                                 Throw New Exception(String.Format("Pack {0} on pallet {1} must be tipped to be untipped.", packNumber, palletNumber))
                             End If
 
@@ -103,7 +103,7 @@ Partial Public Class Pallet
                             cppDtl.PackedOnDate = packedOnDate
                             cppDtl.BestBeforeDate = bestBeforeDate
                             ' Untipped packs are set to PackedAndSold.
-                            cppDtl.PackStatusId = Pack.PackStatuses.PackedAndSold
+                            cppDtl.PackStatusId = PackStatus.PackStatusIndex.PackedAndSold
                             cppDtl.ProductId = productId
                             cppDtl.PackJobId = packJobId
                             cppDtl.PlantingId = plantingId
@@ -147,7 +147,7 @@ Partial Public Class Pallet
                     fairTradePackrun.OpenRecord(packrunId).ThrowIfError()
                     ' Only FairTrade packruns have their FairTrade flag recomputed from what
                     ' remains tipped or allocated.
-                    If fairTradePackrun.PackrunTypeId = Packrun.PackrunTypes.FairTrade Then
+                    If fairTradePackrun.FairTrade Then
                         fairTradePackrun.FairTrade = PackrunHelper.IsTippedOrAllocatedFairTrade(SysArgs, mDbTransaction, packrunId, False)
                         fairTradePackrun.SaveRecord.ThrowIfError()
                     End If

@@ -104,7 +104,7 @@ Partial Public Class Pallet
             result = Nothing
 
             ' Only Normal and Internal orders can be credited by this overload.
-            If credit.Order.OrderTypeId <> OrderOrderTypeId.Normal AndAlso credit.Order.OrderTypeId <> OrderOrderTypeId.Internal Then
+            If credit.Order.OrderTypeId <> OrderType.OrderTypeIndex.Sale AndAlso credit.Order.OrderTypeId <> OrderType.OrderTypeIndex.Internal Then
                 errMsg = "Unable to create credit note for a transfer"
                 Throw New ApplicationException(errMsg)
             End If
@@ -120,7 +120,7 @@ Partial Public Class Pallet
 
                 ' Un-despatching requires a despatched pallet. Any failure inside this loop rolls
                 ' back every pallet already handled.
-                If transType = TransTypeIndex.CreditUnDespatch AndAlso palletRec.PalletStatusId <> PalletPalletStatusId.Despatch Then
+                If transType = TransTypeIndex.CreditUnDespatch AndAlso palletRec.PalletStatusId <> PalletStatus.PalletStatusIndex.Despatched Then
                     errMsg = "Unable to return Pallet that is not despatched"
                     Throw New ApplicationException(errMsg)
                 Else
@@ -129,23 +129,23 @@ Partial Public Class Pallet
                     ' and packs to the credit note's facility, while re-despatch passes -1 as the
                     ' facility.
                     Select Case credit.CreditTypeId
-                        Case CreditCreditTypeId.Return
+                        Case CreditType.CreditTypeIndex.StockReturn
                             Select Case transType
                                 Case TransTypeIndex.CreditUnDespatch
                                     targetFacilityId = credit.FacilityId
-                                    palStatus = PalletPalletStatusId.UnDespatch
-                                    nextPackStatus = PackPackStatusId.CreditUnDespatch
+                                    palStatus = PalletStatus.PalletStatusIndex.Returned
+                                    nextPackStatus = PackStatus.PackStatusIndex.CreditUnDespatch
                                 Case TransTypeIndex.CreditDespatch
                                     targetFacilityId = -1
-                                    palStatus = PalletPalletStatusId.Despatch
-                                    nextPackStatus = PackPackStatusId.CreditDespatch
+                                    palStatus = PalletStatus.PalletStatusIndex.Despatched
+                                    nextPackStatus = PackStatus.PackStatusIndex.CreditDespatch
                             End Select
                         ' Other credit types keep the pallet's own facility and status, and only
                         ' the packs are marked CreditDeleted.
                         Case Else
                             targetFacilityId = palletRec.FacilityId
                             palStatus = palletRec.PalletStatusId
-                            nextPackStatus = PackPackStatusId.CreditDeleted
+                            nextPackStatus = PackStatus.PackStatusIndex.CreditDeleted
                     End Select
 
 
@@ -285,28 +285,28 @@ Partial Public Class Pallet
                 Dim isPartialPallet As Boolean = False
                 Dim isPartialReturn As Boolean = False
                 Select Case credit.CreditTypeId
-                    Case CreditCreditTypeId.Return
+                    Case CreditType.CreditTypeIndex.StockReturn
                         ' remove a pallet (and all packs on it) from an existing credit note that had multiple pallets
                         Dim distinctList As List(Of Integer) = creditDt.AsEnumerable().Select(Function(row) row.NzInt("PalletId")).Distinct().ToList()
                         isPartialReturn = Not distinctList.Contains(CInt(palletRec.ID))
                         targetFacilityId = credit.FacilityId
                         ' Removing a pallet from a Return credit sets it back to Despatch at the
                         ' credit note's facility, and its packs are marked CreditDeleted.
-                        palStatus = PalletPalletStatusId.Despatch
-                        nextPackStatus = PackPackStatusId.CreditDeleted
+                        palStatus = PalletStatus.PalletStatusIndex.Despatched
+                        nextPackStatus = PackStatus.PackStatusIndex.CreditDeleted
                         ' E.g. 12 packs of this pallet on the credit note with 5 being removed
                         ' makes isPartialPallet True. Removing all 12 leaves it False.
                         isPartialPallet = CreditPalletPackCount > palletPackIds(palletId).Count
                     Case Else
                         targetFacilityId = palletRec.FacilityId
                         palStatus = palletRec.PalletStatusId
-                        nextPackStatus = PackPackStatusId.CreditDeleted
+                        nextPackStatus = PackStatus.PackStatusIndex.CreditDeleted
                         isPartialPallet = CreditPalletPackCount > palletPackIds(palletId).Count
                 End Select
 
                 'create transPallet and assign to the TransHeader
                 Dim transPalletRec As TransPallet = transHead.CreateTransPallet
-                If credit.CreditTypeId = CreditCreditTypeId.Return Then
+                If credit.CreditTypeId = CreditType.CreditTypeIndex.StockReturn Then
                     transPalletRec.PalletId = palletId   'palletId
                     transPalletRec.LookupField = palletRec.LookupField
                 Else
@@ -329,7 +329,7 @@ Partial Public Class Pallet
                 For Each childPack As Pack In childPallets
                     Dim transPackRec As TransPack = transHead.CreateTransPack
 
-                    If credit.CreditTypeId = CreditCreditTypeId.Return Then
+                    If credit.CreditTypeId = CreditType.CreditTypeIndex.StockReturn Then
                         If isPartialReturn Then
                             parentPalletId = CInt(childPack.LastDespatchPalletForPack(CInt(childPack.ID)).ID)
                         End If
@@ -438,8 +438,8 @@ Partial Public Class Pallet
             ' For credit rows on a mixed-product despatch, OrderLineId is overwritten in memory
             ' with the first matching sub-product order line, and the packs later carry that value
             ' as their DespatchOrderLineId. If any such row has no match, the whole return fails.
-            If palletPackCreditData.AsEnumerable.Any(Function(credit) credit.NzBool(CreditDB.MixedProductDespatch)) Then
-                For Each creditItem As System.Data.DataRow In palletPackCreditData.AsEnumerable.Where(Function(credit) credit.NzBool(CreditDB.MixedProductDespatch))
+            If palletPackCreditData.AsEnumerable.Any(Function(credit) credit.Nz("MixedProductDespatch", False)) Then
+                For Each creditItem As System.Data.DataRow In palletPackCreditData.AsEnumerable.Where(Function(credit) credit.Nz("MixedProductDespatch", False))
                     Dim subProductFilter As New vw_DespatchSubProductQuantities.FilterArguments
                     subProductFilter.ParentProductId("=") = creditItem.NzInt("ProductId")
                     subProductFilter.DespatchId("=") = creditItem.NzInt("DespatchId")
@@ -465,12 +465,12 @@ Partial Public Class Pallet
 
             ' Unlike the other ReturnPallets overload, which accepts only Normal and Internal
             ' orders, this one rejects only Transfer orders.
-            If orderType = OrderOrderTypeId.Transfer Then
+            If orderType = Global.DorleZa.BusinessObjects.OrderType.OrderTypeIndex.Transfer Then
                 errMsg = "Unable to create credit note for a transfer"
                 Throw New ApplicationException(errMsg)
             End If
 
-            For Each pal As IGrouping(Of Integer, DataRow) In palletPackCreditData.AsEnumerable.GroupBy(Function(g) g.NzInt(Pallet.DB.PalletID))
+            For Each pal As IGrouping(Of Integer, DataRow) In palletPackCreditData.AsEnumerable.GroupBy(Function(g) g.NzInt(FieldNames.PalletId))
                 Dim palletId As Integer = pal(0).NzInt("PalletId")
                 ' ID is set without OpenRecord so that PackCount below counts the packs of this
                 ' pallet.
@@ -482,25 +482,25 @@ Partial Public Class Pallet
                 Dim fullPalNumber As String = pal(0).NzStr("FullPalletNumber")
 
                 ' Checked per pallet group, and one non-despatched pallet aborts the whole return.
-                If transType = TransTypeIndex.CreditUnDespatch AndAlso palStatusId <> PalletPalletStatusId.Despatch Then
+                If transType = TransTypeIndex.CreditUnDespatch AndAlso palStatusId <> PalletStatus.PalletStatusIndex.Despatched Then
                     errMsg = "Unable to return Pallet that is not despatched"
                     Throw New ApplicationException(errMsg)
                 End If
 
-                Dim packs As IEnumerable(Of Pack) = (From r As DataRow In pal Select New Pack(mSysArgs, dbTransaction) With {.ID = r.NzInt(PackDB.PackId)})
+                Dim packs As IEnumerable(Of Pack) = (From r As DataRow In pal Select New Pack(mSysArgs, dbTransaction) With {.ID = r.NzInt(Pack.FieldNames.PackId)})
                 Dim PalletPackCount As Integer = Convert.ToInt32(palletRec.PackCount(True))
 
                 Dim isPartialPallet As Boolean = False
                 Dim childPalletNo As String = String.Empty
 
-                If creditTypeId = CreditCreditTypeId.Return Then
+                If creditTypeId = CreditType.CreditTypeIndex.StockReturn Then
                     ' check if we are returning some but not all pallet packs
                     isPartialPallet = (PalletPackCount > palletPackIds(palletId).Count)
                     Select Case transType
                         Case TransTypeIndex.CreditUnDespatch
                             targetFacilityId = CreditFacilityId
-                            palStatus = PalletPalletStatusId.UnDespatch
-                            nextPackStatus = PackPackStatusId.CreditUnDespatch
+                            palStatus = PalletStatus.PalletStatusIndex.Returned
+                            nextPackStatus = PackStatus.PackStatusIndex.CreditUnDespatch
                             If isPartialPallet Then
                                 If Not CreatePartialReturnPallet(childPalletNo, partialPallet, palletId, packs, despatchId, palTypeId, CreditFacilityId, errMsg, dbTransaction) Then
                                     Throw New ApplicationException(errMsg)
@@ -513,14 +513,14 @@ Partial Public Class Pallet
                         Case TransTypeIndex.CreditDespatch
                             ' Re-despatch passes -1 as the facility, as the other overload does.
                             targetFacilityId = -1
-                            palStatus = PalletPalletStatusId.Despatch
-                            nextPackStatus = PackPackStatusId.CreditDespatch
+                            palStatus = PalletStatus.PalletStatusIndex.Despatched
+                            nextPackStatus = PackStatus.PackStatusIndex.CreditDespatch
                     End Select
                 Else
                     ' Creditype == Remove
                     targetFacilityId = palletFacilityId
                     palStatus = palStatusId
-                    nextPackStatus = PackPackStatusId.CreditDeleted
+                    nextPackStatus = PackStatus.PackStatusIndex.CreditDeleted
                     ' removing existing pallets
                 End If
 

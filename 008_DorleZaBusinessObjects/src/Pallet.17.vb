@@ -86,7 +86,7 @@ Partial Public Class Pallet
 					End If
 				End If
 
-				Dim allPacksOnPallet = groupPallet.Select(Function(row) New Pack(row, mSysArgs, trs))
+				Dim allPacksOnPallet = groupPallet.Select(Function(row) New Pack(mSysArgs, trs) With {.ID = row.NzInt("PackId")})
 				Dim originalPackCount As Integer = Convert.ToInt32(thisPallet.PackCount(True))
 
 				Dim forSale = False
@@ -454,7 +454,7 @@ Partial Public Class Pallet
 				filterArgs.PackrunId("=") = packrunid
 				' Each packrun is filtered by every QC lot id on the pallet. Only lots that
 				' belong to both the packrun and the pallet are matched.
-				filterArgs.PackrunQcLotIdParam("=") = packQcIds
+				filterArgs.Ids("=") = packQcIds
 				Dim qcLotTable As DataTable = packrunQcLotObj.ListAsDataTable(filterArgs)
 				For Each qcLotRow As DataRow In qcLotTable.Rows
 					' Markets are read as of the current time.

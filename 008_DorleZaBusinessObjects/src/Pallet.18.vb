@@ -198,7 +198,7 @@ Partial Public Class Pallet
                             Throw New Exception(errorString)
                         End If
 
-                        If Not MovePacksToPallet(palletNumber, packNumberList, errorString, tran, movedFromFacilityId:=Nothing, allowCrossFacilityMove:=False, deviceName:="", transType:=TransTypeIndex.TT49_CreateReworkBin) Then
+                        If Not MovePacksToPallet(palletNumber, packNumberList, errorString, tran, deviceName:="", transType:=TransTypeIndex.TT49_CreateReworkBin) Then
                             Throw New Exception(errorString)
                         End If
                     Next
@@ -215,7 +215,7 @@ Partial Public Class Pallet
                         Throw New Exception(errorString)
                     End If
 
-                    If Not MovePacksToPallet(palletNumber, packNumberList, errorString, tran, movedFromFacilityId:=Nothing, allowCrossFacilityMove:=False, deviceName:="", transType:=TransTypeIndex.TT49_CreateReworkBin) Then
+                    If Not MovePacksToPallet(palletNumber, packNumberList, errorString, tran, deviceName:="", transType:=TransTypeIndex.TT49_CreateReworkBin) Then
                         Throw New Exception(errorString)
                     End If
 
@@ -224,7 +224,7 @@ Partial Public Class Pallet
                 Dim palletNumbers = New List(Of String)
                 palletNumbers.Add(palletNumber)
 
-                If Not (New InwardsReceipt(mSysArgs, tran).ReceiptPalletToFacility(palletNumbers, receipt.DestinationFacilityId, receipt.ID, errorString, , tran, raiseNegativesError:=True)) Then
+                If Not (New InwardsReceipt(mSysArgs, tran).ReceiptPalletToFacility(palletNumbers, receipt.DestinationFacilityId, receipt.ID, errorString, False, tran)) Then
                     Throw New Exception(errorString)
                 End If
 
@@ -336,7 +336,7 @@ Partial Public Class Pallet
                     listPal.Add(.ID)
                     ' Any failure here, including an empty result, leaves MarketHolds blank
                     ' rather than failing the whole detail row.
-                    marketHolds = New vw_PalletExcludedMarkets(sysArgs).ExcludedMarketCodesStringForPallets(listPal).Rows(0)("Excluded Markets").ToString
+                    marketHolds = New vw_PalletExcludedMarkets(sysArgs, Nothing).ExcludedMarketCodesStringForPallets(listPal).Rows(0)("Excluded Markets").ToString
                 Catch ex As Exception
                     marketHolds = ""
                 End Try
@@ -355,7 +355,7 @@ Partial Public Class Pallet
             If productToPalletType.OpenRecordWithProperties(filterArgs, {"UnitsPerPallet"}).Result = IMethodResult.MethodResultStatus.Successful Then
                 unitsPerPallet = Convert.ToInt32(productToPalletType.UnitsPerPallet) 'Add the units per pallet to the ptpt info
             End If
-            ' Bin pallets show their summed pack weight. FactorRun products show summed weight
+            ' Bin pallets show their summed pack weight. Products reported in Kg show summed weight
             ' only when the registry setting is on. All other pallets show
             ' "count/UnitsPerPallet", for example "12/40", or the count alone when
             ' UnitsPerPallet is 0 or no ProductToPalletType row was found.
@@ -364,7 +364,7 @@ Partial Public Class Pallet
             Else
                 If Registry.AppReg(sysArgs).ModifyPalletEnquiryOnReportingUnit Then
                     Select Case .Product.ReportingUnitId
-                        Case ReportingUnit.ReportingUnitIndex.FactorRun
+                        Case OrderUnitType.OrderUnitTypeIndex.Kg
                             dr("Units") = String.Format("{0}", .Packs.Sum(Function(p) p.Weight))
                         Case Else
                             If unitsPerPallet > 0 Then

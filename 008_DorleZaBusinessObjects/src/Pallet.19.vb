@@ -634,7 +634,7 @@ Quantity DESC"
 
 			errMsg = ex.Message
 
-			PalletPacksCache.StopCaching()
+			Globals.PalletPacksCache.StopCaching()
 
 			Return False
 
@@ -728,7 +728,7 @@ Quantity DESC"
 
 			errmsg = ex.Message
 
-			PalletPacksCache.StopCaching()
+			Globals.PalletPacksCache.StopCaching()
 
 			Return False
 

@@ -286,6 +286,15 @@ Partial Public Class Pallet
         End Set
     End Property
 
+    ''' <summary>
+    ''' The number the customer knows the pallet by: the alternate number printed on despatch documents.
+    ''' </summary>
+    Public ReadOnly Property CustomerPalletNum As String
+        Get
+            Return AlternatePalletNumber
+        End Get
+    End Property
+
     <DisplayName("Exported Over Api")> _
     <RadPropertyKey("[dbo].[Pallet]", "ExportedOverApi")> _
     <UIHint("CheckBox")> _
@@ -699,6 +708,19 @@ Partial Public Class Pallet
     End Function
 
     ''' <summary>
+    ''' Only the listed properties are fetched; the other fields keep their column defaults.
+    ''' </summary>
+    Public Function ListAsPalletsWithProperties(ByVal filterArgs As IFilterArguments, ByVal propertyList As IEnumerable(Of String)) As List(Of Pallet)
+        Dim results As New List(Of Pallet)
+        For Each row As DataRow In CType(MyBase.FetchListWithProperties(filterArgs, propertyList), DataTable).Rows
+            Dim record As New Pallet(mSysArgs, mDbTransaction)
+            record.OpenRecordByDataRow(row)
+            results.Add(record)
+        Next
+        Return results
+    End Function
+
+    ''' <summary>
     ''' Applicible for Receipt transaction pallet
     ''' </summary>
     ''' <returns></returns>
@@ -787,7 +809,7 @@ Partial Public Class Pallet
         ' Despite the variable name, this holds an order type and not an id. It is compared
         ' against the Transfer type index.
         Dim transferOrderId = GetLatestDespatchOrderType(receipt.DestinationFacilityId)
-        If transferOrderId <> DespatchOrderType.DespatchOrderTypeIndex.Transfer Then
+        If transferOrderId <> OrderType.OrderTypeIndex.Transfer Then
             Throw New ApplicationException($"Pallet {LookupField} is not on a valid transfer for this receipt.")
         End If
     End Sub

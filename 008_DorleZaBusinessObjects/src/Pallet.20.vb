@@ -318,9 +318,9 @@ Partial Public Class Pallet
             paramList.PackrunTypeId("=") = packrunTypeId
             If .OpenRecordByFilterArguments(paramList).Result = IMethodResult.MethodResultStatus.Successful Then
                 Select Case .ProductTypeId
-                    Case ProductTypeIndex.Both
+                    Case PackrunTypeProduct.ProductTypeIndex.Both
                         'No need to validate stock type restriction
-                    Case ProductTypeIndex.Inwards
+                    Case PackrunTypeProduct.ProductTypeIndex.Inwards
                         If Not inwardsProduct Then
                             ' The packrun type and the pallet are loaded only to build the failure
                             ' message.
@@ -334,7 +334,7 @@ Partial Public Class Pallet
                             palletRecord.OpenRecordByFilterArguments(palletArgs)
                             Return New MethodResult(IMethodResult.MethodResultStatus.Failure, String.Format("Pallet {0}: Outwards product cannot be tipped against a {1} packrun.", palletRecord.LookupField, packrunTypeRecord.PackrunTypeDescription))
                         End If
-                    Case ProductTypeIndex.Outwards
+                    Case PackrunTypeProduct.ProductTypeIndex.Outwards
                         If inwardsProduct Then
                             Dim packrunTypeRecord = New PackrunType(mSysArgs)
                             Dim palletRecord = New Pallet(mSysArgs)

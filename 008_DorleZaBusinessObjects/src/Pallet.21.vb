@@ -232,7 +232,7 @@ Partial Public Class Pallet
                 ' skipped without error.
                 If removeIndicator Then
                     Dim palletIndicators As IEnumerable(Of PalletToPalletIndicator) = (From pi In p.PalletToPalletIndicators
-                                                      Where pi.PalletIndicatorTypeId = palletIndicatorTypeId
+                                                      Where pi.PalletIndicator.PalletIndicatorTypeId = palletIndicatorTypeId
                                                       )
 
                     If palletIndicators IsNot Nothing AndAlso palletIndicators.Count > 0 Then

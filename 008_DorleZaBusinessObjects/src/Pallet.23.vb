@@ -35,7 +35,7 @@ Partial Public Class Pallet
 		args.PalletStatusId("=") = 1
 		args.FacilityId("=") = sourceFacilityId
 
-		Dim inventoryData As DataTable = New vw_PalletListForMarketStoreSale(mSysArgs).ListAsDataTable(args)
+		Dim inventoryData As DataTable = New vw_PalletListForMarketStoreSale(mSysArgs, mDbTransaction).ListAsDataTable(args)
 		' These columns are added before the Clone calls so that both output tables carry them.
 		inventoryData.Columns.Add("SelectedQuantity", GetType(Decimal))
 		inventoryData.Columns.Add("SelectedWeight", GetType(Decimal))
@@ -45,13 +45,13 @@ Partial Public Class Pallet
 
 		Dim rolledUpData As DataTable = inventoryData.Clone
 		rolledUpInventory = inventoryData.Clone
-		For Each product In (From dr In productData Group By ProductId = dr.NzInt("ProductId"),
+		For Each productGroup In (From dr In productData Group By ProductId = dr.NzInt("ProductId"),
 		 SupplierId = dr.NzInt("SupplierId"), PackDate = dr.NzDate("PackDate") Into Group)
 
 
-			Dim supId = (From dr In product.Group Select dr.NzInt("SupplierId")).Take(1).Single
-			Dim proId = (From dr In product.Group Select dr.NzInt("ProductId")).Take(1).Single
-			Dim pDate = CDate((From dr In product.Group Select dr("PackDate")).Take(1).Single)
+			Dim supId = (From dr In productGroup.Group Select dr.NzInt("SupplierId")).Take(1).Single
+			Dim proId = (From dr In productGroup.Group Select dr.NzInt("ProductId")).Take(1).Single
+			Dim pDate = CDate((From dr In productGroup.Group Select dr("PackDate")).Take(1).Single)
 
 			' Largest pallets come first, so the fewest pallets are used to cover the order.
 			Dim supProdPackOrderedByUnits = From record In inventoryData
@@ -60,7 +60,7 @@ Partial Public Class Pallet
 
 
 			If supProdPackOrderedByUnits.Count = 0 Then
-				Dim prodDesc = (From row In product.Group Select row.NzStr("ProductDescription")).Take(1).Single
+				Dim prodDesc = (From row In productGroup.Group Select row.NzStr("ProductDescription")).Take(1).Single
 				Dim pd = Format(pDate, "dd/MM/yyyy")
 				Dim sup As New Supplier(mSysArgs)
 				Dim supCode = "Unknown"
@@ -80,14 +80,14 @@ Partial Public Class Pallet
 				' The Count check above matters because CopyToDataTable throws on an empty
 				' sequence.
 				Dim orderedPallets = supProdPackOrderedByUnits.CopyToDataTable
-				Dim unitsReqd = (From dr In product.Group Select dr.NzDec("UnitQuantity")).Sum
+				Dim unitsReqd = (From dr In productGroup.Group Select dr.NzDec("UnitQuantity")).Sum
 				Dim totalUnits = (From dr In orderedPallets Select dr.NzInt("Units", 0)).Sum
 				Dim unitsRequired = unitsReqd
 				' iPall indexes the order lines in the group, not the pallets. unitsReqForPall is
 				' what the current line still needs.
 				Dim iPall As Integer = 0
 				Dim unitsLeft As Decimal = 0
-				Dim unitsReqForPall = product.Group(iPall).NzDec("UnitQuantity")
+				Dim unitsReqForPall = productGroup.Group(iPall).NzDec("UnitQuantity")
 
 				For Each pall As DataRow In orderedPallets.Rows
 					'only deal with pallets where the total qunatity is all packed together, otherwise
@@ -103,8 +103,8 @@ Partial Public Class Pallet
 							'Pall added once, only add in next iteration if the required units are greater than availavble units
 							pall("SelectedQuantity") = pall("Units")
 							pall("SelectedWeight") = pall("PackWeight")
-							pall("Price") = product.Group(iPall)("Price")
-							pall("OrderLineID") = product.Group(iPall).NzInt("OrderLineID")
+							pall("Price") = productGroup.Group(iPall)("Price")
+							pall("OrderLineID") = productGroup.Group(iPall).NzInt("OrderLineID")
 							' ImportRow copies the values as they are now, so later edits to pall
 							' do not change the rows already imported.
 							rolledUpInventory.ImportRow(pall)
@@ -116,11 +116,11 @@ Partial Public Class Pallet
 							unitsReqForPall -= CInt(pall("Units"))
 
 							If unitsReqForPall <= 0 Then
-								If product.Group.Count <= iPall + 1 Then
+								If productGroup.Group.Count <= iPall + 1 Then
 									Exit For
 								Else
 									iPall += 1
-									unitsReqForPall = product.Group(iPall).NzDec("UnitQuantity")
+									unitsReqForPall = productGroup.Group(iPall).NzDec("UnitQuantity")
 								End If
 							End If
 
@@ -141,19 +141,19 @@ Partial Public Class Pallet
 							' Once the lines run out the loop is left, so a zero here only happens
 							' on the first pass.
 							If unitsReqForPall = 0 Then '0 would only occur first time in loop
-								unitsReqForPall = product.Group(iPall).NzDec("UnitQuantity")
+								unitsReqForPall = productGroup.Group(iPall).NzDec("UnitQuantity")
 							End If
 							If unitsReqForPall >= thisPallUnits Then
 								pall("SelectedQuantity") = thisPallUnits
 								pall("SelectedWeight") = wholeWeight
-								pall("Price") = product.Group(iPall)("Price")
-								pall("OrderLineID") = product.Group(iPall).NzInt("OrderLineID")
+								pall("Price") = productGroup.Group(iPall)("Price")
+								pall("OrderLineID") = productGroup.Group(iPall).NzInt("OrderLineID")
 								unitsLeft = 0
 							Else
 								pall("SelectedQuantity") = unitsReqForPall
 								pall("SelectedWeight") = indWeight * unitsReqForPall
-								pall("Price") = product.Group(iPall)("Price")
-								pall("OrderLineID") = product.Group(iPall).NzInt("OrderLineID")
+								pall("Price") = productGroup.Group(iPall)("Price")
+								pall("OrderLineID") = productGroup.Group(iPall).NzInt("OrderLineID")
 								unitsLeft = thisPallUnits - unitsReqForPall
 								thisPallUnits = unitsReqForPall
 							End If
@@ -165,13 +165,13 @@ Partial Public Class Pallet
 							unitsReqForPall -= thisPallUnits
 
 							If unitsReqForPall <= 0 Then
-								If product.Group.Count <= iPall + 1 Then
+								If productGroup.Group.Count <= iPall + 1 Then
 									' Exit For leaves the pallet loop as well as the Do loop,
 									' which ends this product group.
 									Exit For
 								Else
 									iPall += 1
-									unitsReqForPall = product.Group(iPall).NzDec("UnitQuantity")
+									unitsReqForPall = productGroup.Group(iPall).NzDec("UnitQuantity")
 								End If
 							End If
 							If unitsLeft = 0 Then
@@ -191,7 +191,7 @@ Partial Public Class Pallet
 				'warn if product selected was not enough to fulfill the order
 				If unitsReqd > 0 Then
 					'#1201 - changed copy to give clearer information to the user
-					Dim prodDesc = (From row In product.Group Select row.NzStr("ProductDescription")).Take(1).Single
+					Dim prodDesc = (From row In productGroup.Group Select row.NzStr("ProductDescription")).Take(1).Single
 					' totalUnits is everything found for this group, counting whole pallets too.
 					unavailableStock.Add(
 					 String.Format("There was insufficient instore quantity for {0}, the remaining {1} have been despatched instead of the selected {2}.",
@@ -213,7 +213,7 @@ Partial Public Class Pallet
 		args.ProductIds("=") = productIds
 		args.PackDate("=") = packDates
 		args.DespatchId("=") = despatchId
-		Dim inventoryData As DataTable = New vw_PalletListForUndespatchMarketStore(mSysArgs).ListAsDataTable(args)
+		Dim inventoryData As DataTable = New vw_PalletListForUndespatchMarketStore(mSysArgs, mDbTransaction).ListAsDataTable(args)
 		inventoryData.Columns.Add("Price", GetType(Decimal))
 
 		Dim rolledUpData As DataTable = inventoryData.Clone
@@ -247,7 +247,7 @@ Partial Public Class Pallet
 				For Each inp In resellPalletList.InBatches(1500)
 					Dim resellFilter As New vw_RolledUpPalletListForMarketStoreSale.FilterArguments
 					resellFilter.AddParameter("vw_RolledUpPalletListForMarketStoreSale", "PalletId", DbType.Int32, inp.ToList, "IN")
-					rolledUpPalletData.Merge(New vw_RolledUpPalletListForMarketStoreSale(mSysArgs).ListAsDataTable(resellFilter))
+					rolledUpPalletData.Merge(New vw_RolledUpPalletListForMarketStoreSale(mSysArgs, mDbTransaction).ListAsDataTable(resellFilter))
 				Next
 
 			End If

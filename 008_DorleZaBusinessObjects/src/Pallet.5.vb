@@ -75,6 +75,109 @@ Partial Public Class Pallet
         filterArgs.LocationRoomAreaId = value
         RecordCountByLocationRoomAreaId = RecordCount(filterArgs)
     End Function
+    Public Function RecordCountByPalletTypeId(ByVal value As Integer, ByVal deletedDate As DateTime) As Integer
+        Dim filterArgs As FilterArguments = New FilterArguments
+
+        filterArgs.DeletedDate(">=") = deletedDate
+        filterArgs.PalletTypeId = value
+        RecordCountByPalletTypeId = RecordCount(filterArgs)
+    End Function
+    Public Function RecordCountByPalletStatusId(ByVal value As Integer, ByVal deletedDate As DateTime) As Integer
+        Dim filterArgs As FilterArguments = New FilterArguments
+
+        filterArgs.DeletedDate(">=") = deletedDate
+        filterArgs.PalletStatusId = value
+        RecordCountByPalletStatusId = RecordCount(filterArgs)
+    End Function
+    Public Function RecordCountByTippedPackrunId(ByVal value As Integer, ByVal deletedDate As DateTime) As Integer
+        Dim filterArgs As FilterArguments = New FilterArguments
+
+        filterArgs.DeletedDate(">=") = deletedDate
+        filterArgs.TippedPackrunId = value
+        RecordCountByTippedPackrunId = RecordCount(filterArgs)
+    End Function
+    Public Function RecordCountByProductId(ByVal value As Integer, ByVal deletedDate As DateTime) As Integer
+        Dim filterArgs As FilterArguments = New FilterArguments
+
+        filterArgs.DeletedDate(">=") = deletedDate
+        filterArgs.ProductId = value
+        RecordCountByProductId = RecordCount(filterArgs)
+    End Function
+    Public Function RecordCountByLocationRowId(ByVal value As Integer, ByVal deletedDate As DateTime) As Integer
+        Dim filterArgs As FilterArguments = New FilterArguments
+
+        filterArgs.DeletedDate(">=") = deletedDate
+        filterArgs.LocationRowId = value
+        RecordCountByLocationRowId = RecordCount(filterArgs)
+    End Function
+    Public Function RecordCountByLocationRoomId(ByVal value As Integer, ByVal deletedDate As DateTime) As Integer
+        Dim filterArgs As FilterArguments = New FilterArguments
+
+        filterArgs.DeletedDate(">=") = deletedDate
+        filterArgs.LocationRoomId = value
+        RecordCountByLocationRoomId = RecordCount(filterArgs)
+    End Function
+    Public Function RecordCountByFacilityId(ByVal value As Integer, ByVal deletedDate As DateTime) As Integer
+        Dim filterArgs As FilterArguments = New FilterArguments
+
+        filterArgs.DeletedDate(">=") = deletedDate
+        filterArgs.FacilityId = value
+        RecordCountByFacilityId = RecordCount(filterArgs)
+    End Function
+
+    ''' <summary>
+    ''' Lists pallets linked to the given id whose DeletedDate is on or after deletedDate. The
+    ''' ListAsPalletsBy methods below differ only in which link column they filter.
+    ''' </summary>
+    Public Function ListAsPalletsByPalletTypeId(ByVal value As Integer, ByVal deletedDate As DateTime) As List(Of Pallet)
+        Dim filterArgs As FilterArguments = New FilterArguments
+
+        filterArgs.DeletedDate(">=") = deletedDate
+        filterArgs.PalletTypeId = value
+        Return ListAsPallets(filterArgs)
+    End Function
+    Public Function ListAsPalletsByPalletStatusId(ByVal value As Integer, ByVal deletedDate As DateTime) As List(Of Pallet)
+        Dim filterArgs As FilterArguments = New FilterArguments
+
+        filterArgs.DeletedDate(">=") = deletedDate
+        filterArgs.PalletStatusId = value
+        Return ListAsPallets(filterArgs)
+    End Function
+    Public Function ListAsPalletsByTippedPackrunId(ByVal value As Integer, ByVal deletedDate As DateTime) As List(Of Pallet)
+        Dim filterArgs As FilterArguments = New FilterArguments
+
+        filterArgs.DeletedDate(">=") = deletedDate
+        filterArgs.TippedPackrunId = value
+        Return ListAsPallets(filterArgs)
+    End Function
+    Public Function ListAsPalletsByProductId(ByVal value As Integer, ByVal deletedDate As DateTime) As List(Of Pallet)
+        Dim filterArgs As FilterArguments = New FilterArguments
+
+        filterArgs.DeletedDate(">=") = deletedDate
+        filterArgs.ProductId = value
+        Return ListAsPallets(filterArgs)
+    End Function
+    Public Function ListAsPalletsByInwardsReceiptId(ByVal value As Integer, ByVal deletedDate As DateTime) As List(Of Pallet)
+        Dim filterArgs As FilterArguments = New FilterArguments
+
+        filterArgs.DeletedDate(">=") = deletedDate
+        filterArgs.InwardsReceiptId = value
+        Return ListAsPallets(filterArgs)
+    End Function
+    Public Function ListAsPalletsByFacilityId(ByVal value As Integer, ByVal deletedDate As DateTime) As List(Of Pallet)
+        Dim filterArgs As FilterArguments = New FilterArguments
+
+        filterArgs.DeletedDate(">=") = deletedDate
+        filterArgs.FacilityId = value
+        Return ListAsPallets(filterArgs)
+    End Function
+    Public Function ListAsPalletsByHarvestEventId(ByVal value As Integer, ByVal deletedDate As DateTime) As List(Of Pallet)
+        Dim filterArgs As FilterArguments = New FilterArguments
+
+        filterArgs.DeletedDate(">=") = deletedDate
+        filterArgs.HarvestEventId = value
+        Return ListAsPallets(filterArgs)
+    End Function
 
 #Region " New "
 

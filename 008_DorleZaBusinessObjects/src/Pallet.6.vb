@@ -94,7 +94,7 @@ PackJob.PackJobId
     Dim allowedStatuses As IEnumerable(Of Integer) = {1, 7}
     Dim query = RadQueryBuilder.RadQueryBuilderUtils.BuildQuery(New Pallet(sysArgs)).Select(Of Pallet)({"PalletStatusId"})
     Dim filters As New FilterArguments
-    filters.PalletId("=") = palletIds.ToList
+    filters.PalletIDs("=") = palletIds.ToList
     Dim statusIds As List(Of Integer) = query.ExecuteToList(Of Integer)(0, filters, False)
     If statusIds.Count = 0 Then
       Return False
@@ -123,7 +123,7 @@ PackJob.PackJobId
     End If
     Dim query = RadQueryBuilder.RadQueryBuilderUtils.BuildQuery(New Pallet(sysArgs)).Select(Of Pallet)({"PalletStatusId"})
     Dim filters As New FilterArguments
-    filters.PalletId("=") = palletIds.ToList
+    filters.PalletIDs("=") = palletIds.ToList
     Return query.ExecuteToList(Of Integer)(0, filters, False).All(Function(statusId) validStatuses.Contains(statusId))
   End Function
 
@@ -142,7 +142,7 @@ PackJob.PackJobId
     End If
     Dim query = RadQueryBuilder.RadQueryBuilderUtils.BuildQuery(New Pallet(sysArgs)).Select(Of Pallet)({"PalletStatusId"})
     Dim filters As New FilterArguments
-    filters.PalletId("=") = palletIds.ToList
+    filters.PalletIDs("=") = palletIds.ToList
     Return query.ExecuteToList(Of Integer)(0, filters, False).All(Function(statusId) validStatuses.Contains(statusId))
   End Function
 
@@ -426,7 +426,7 @@ HAVING
           Dim filterArgs As New DespatchAllocatePallet.FilterArguments
           Dim palletListBefore As New DataTable
           filterArgs.DespatchId("=") = fromDespatchId
-          filterArgs.PalletId("=") = palletIds.ToList
+          filterArgs.PalletIds("=") = palletIds.ToList
           Dim despatchAllocatePalletBo As New DespatchAllocatePallet(sysArgs, trans)
           palletListAfter = (From row In despatchAllocatePalletBo.ListAsDataTable(filterArgs) Select CInt(row("PalletId"))).Distinct
 

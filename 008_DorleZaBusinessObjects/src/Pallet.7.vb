@@ -20,7 +20,7 @@ Partial Public Class Pallet
 
     Public Overrides Property ID() As Object
         Get
-            Return MyBase.ID
+            Return If(IsDBNull(mDataRow("PalletId")), 0, mDataRow("PalletId"))
         End Get
         Set(ByVal value As Object)
             ' Both Nothing and DBNull are stored as DBNull, so the row never holds a .NET null.
@@ -175,11 +175,11 @@ Partial Public Class Pallet
         ' The allowed statuses depend on the session setting. With it on, only Packed pallets
         ' qualify; with it off, Instore and InTransit pallets qualify.
         If Application.SessionCache.PalletsCreatedInPackedStatus Then
-            validStatusIds.Add(PalletStatusIndex.Packed)
+            validStatusIds.Add(PalletStatus.PalletStatusIndex.Packed)
             errorMessage = "Pallet must be in a packed status to be reworked"
         Else
-            validStatusIds.Add(PalletStatusIndex.Instore)
-            validStatusIds.Add(PalletStatusIndex.InTransit)
+            validStatusIds.Add(PalletStatus.PalletStatusIndex.Instore)
+            validStatusIds.Add(PalletStatus.PalletStatusIndex.InTransit)
         End If
 
         Try
@@ -310,8 +310,8 @@ Partial Public Class Pallet
     Public Function UpdatePalletMarketsByBatch(batchId As Integer) As IMethodResult
 
         Dim validStatusIds As New List(Of Integer)
-        validStatusIds.Add(PalletStatusIndex.Instore)
-        validStatusIds.Add(PalletStatusIndex.Packed)
+        validStatusIds.Add(PalletStatus.PalletStatusIndex.Instore)
+        validStatusIds.Add(PalletStatus.PalletStatusIndex.Packed)
 
         Dim palletList = New vw_PalletListByBatch(Me.mSysArgs, Nothing)
         Dim fa = New vw_PalletListByBatch.FilterArguments()
@@ -348,8 +348,8 @@ Partial Public Class Pallet
         packrunQcLotId As Integer, tran As DbTransaction) As IMethodResult
 
         Dim validStatusIds As New List(Of Integer)
-        validStatusIds.Add(PalletStatusIndex.Instore)
-        validStatusIds.Add(PalletStatusIndex.Packed)
+        validStatusIds.Add(PalletStatus.PalletStatusIndex.Instore)
+        validStatusIds.Add(PalletStatus.PalletStatusIndex.Packed)
 
         Dim palletList = New vw_PalletListByPackrunQcLot(Me.mSysArgs, tran)
         Dim fa = New vw_PalletListByPackrunQcLot.FilterArguments()
@@ -416,10 +416,10 @@ Partial Public Class Pallet
             Return -1
         End If
 
-        ' Picks the first receipt that has not been reversed. First throws
-        ' InvalidOperationException if every receipt for the pallet has been reversed.
+        ' Picks the first receipt pallet that is not deleted. First throws
+        ' InvalidOperationException if every receipt pallet for the pallet is deleted.
         Dim irpUsed As InwardsReceiptPallet = (From receiptPallet As InwardsReceiptPallet In inwardsReceipts
-                                                Where receiptPallet.ReversingInwardsReceiptId = Nothing).First
+                                                Where receiptPallet.RecordIsDeleted = False).First
 
         Return irpUsed.InwardsReceiptId
 
@@ -430,7 +430,7 @@ Partial Public Class Pallet
     ''' no packs passes the packrun check.
     ''' </summary>
     Public Sub CheckForReturnDespatch()
-        If Me.PalletStatusId <> PalletStatusIndex.Instore Then
+        If Me.PalletStatusId <> PalletStatus.PalletStatusIndex.Instore Then
 
             Throw New ApplicationException(
             "Failed to load packrun, not all pallets are instore")
@@ -599,7 +599,7 @@ Partial Public Class Pallet
             Dim success2 As Boolean = DispatchPallets(errMsg,
                 pallets.Select(Function(p) CInt(p.ID)),
                 CInt(transferDespatch.ID), DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.AutoPalletTransferDespatch,
-                ProductSizingScanningModeIndex.OneShot, False, validator, trans, False, True, Nothing, False, deviceName)
+                1, False, validator, trans, False, True, Nothing, False, deviceName)
 
             LogAutoTransferMessage("DispatchPallets " & errMsg, success2, MethodBase.GetCurrentMethod.Name)
 
@@ -612,7 +612,7 @@ Partial Public Class Pallet
                     For Each currentPallet As Pallet In pallets
                         With currentPallet
                             .OpenRecord(CInt(currentPallet.ID))
-                            .PalletStatusId = PalletStatusIndex.InTransit
+                            .PalletStatusId = PalletStatus.PalletStatusIndex.InTransit
                             errRes = .SaveRecord()
                             LogAutoTransferMessage(currentPallet.LookupField & " In Transit Status Update",
                                 errRes.Result = IMethodResult.MethodResultStatus.Success, MethodBase.GetCurrentMethod.Name)
@@ -697,14 +697,14 @@ Partial Public Class Pallet
                                                    ByRef errMsg As String, ByVal pal As Pallet) As IMethodResult
         Dim res = New MethodResult(IMethodResult.MethodResultStatus.Success)
 
-        If receiptTypeId = InwardsReceiptTypeIndex.FacilityIntake Then
+        If receiptTypeId = InwardsReceiptType.InwardsReceiptTypeIndex.FromFacility Then
             If pal.FacilityId <> sourceFacilityId Then
                 errMsg = "The source facility of the Inwards Receipt does not match the Pallet's facility."
                 res = New MethodResult(IMethodResult.MethodResultStatus.Abort)
             End If
         End If
 
-        If pal.PalletStatusId <> PalletStatusIndex.Instore Then
+        If pal.PalletStatusId <> PalletStatus.PalletStatusIndex.Instore Then
             errMsg = "The selected pallet does not have a status of Instore."
             res = New MethodResult(IMethodResult.MethodResultStatus.Abort)
         End If

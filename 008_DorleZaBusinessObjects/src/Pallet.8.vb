@@ -48,7 +48,7 @@ Partial Public Class Pallet
 				If methodResult.Result <> IMethodResult.MethodResultStatus.Success Then
 					Throw New ApplicationException($"Unable to open pallet record. {methodResult.ErrorMessage}")
 				End If
-				methodResult.Complete()
+				methodResult.ThrowIfError()
 
 				' The expected status depends on the session setting. Any other status aborts the
 				' whole batch.
@@ -64,7 +64,7 @@ Partial Public Class Pallet
 
 				Dim newTransPallet As TransPallet = transHeader.CreateTransPallet()
 				newTransPallet.PalletId = palletID
-				newTransPallet.PalletStatusId = PalletStatus.PalletStatusIndex.WrittenOff
+				newTransPallet.PalletStatusId = PalletStatus.PalletStatusIndex.WriteOff
 				newTransPallet.LookupField = palletClass.LookupField
 				newTransPallet.FullPalletNumber = palletClass.FullPalletNumber
 				newTransPallet.FacilityId = palletClass.FacilityId

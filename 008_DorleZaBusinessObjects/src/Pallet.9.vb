@@ -501,7 +501,7 @@ Partial Public Class Pallet
                     td.FullPalletNumber = CalculatePalletNumber(palletNumber, mdbtransaction)
                     td.LookupField = palletNumber
                     td.PalletTypeId = harvestEvent.PalletTypeId
-                    td.PalletStatusId = PalletStatus.PalletStatusIndex.Receipted
+                    td.PalletStatusId = PalletStatus.PalletStatusIndex.Inbound
                     td.DespatchId = -1
                     td.InwardsReceiptId = receipt.ID
                     td.FacilityId = -1

@@ -120,6 +120,11 @@ Partial Public Class Pallet
 	''' </summary>
 	Public Const TABLE_NAME As System.String = "[dbo].[Pallet]"
 
+	''' <summary>
+	''' Link id of a record linked to nothing; link columns such as Pack.PalletId default to it.
+	''' </summary>
+	Private Const CLEAR_ID As Integer = -1
+
     Private _packWeight As Decimal
     Private _packCount As Decimal
 
@@ -139,6 +144,15 @@ Partial Public Class Pallet
             ' nonzero count stays until recalculate is True.
             If _packCount = 0 OrElse recalculate Then _packCount = GetPackCount()
             Return _packCount
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Quantity packed on the pallet; a pack's quantity is its Weight (see Pack.Quantity).
+    ''' </summary>
+    Public ReadOnly Property PackedQuantity(Optional recalculate As Boolean = False) As Decimal
+        Get
+            Return PackWeight(recalculate)
         End Get
     End Property
 

@@ -20,7 +20,7 @@ Public Class PalletBaseLabelDefinition
 
     Public Shared Function FillLabelData(args As Packing.PackingRequestArgs, labelTemplate As FixedLabelTemplate) As IMethodResult
 
-        Dim labelData As New Packing.PalletBaseLabelData(labelTemplate.ID)
+        Dim labelData As New LabelData(labelTemplate.ID)
 
         With labelData.LabelData
             .Add(Tags.FRUIT_SIZE, args.Cache.FruitSizeCode)

@@ -1204,6 +1204,15 @@ Imports DorleZa.Interfaces
         Return myDbCommand
     End Function
 
+    ''' <summary>
+    ''' DbType of a PalletLine column, taken from its type in mDataTableInit.
+    ''' </summary>
+    Private Function GetDataBaseType(ByVal tableName As String, ByVal fieldName As String) As DbType
+        Dim columnType As Type = mDataTable.Columns(fieldName).DataType
+        If columnType Is GetType(Byte()) Then Return DbType.Binary
+        Return Util.GetDbType(columnType)
+    End Function
+
     Protected Overrides Sub SaveRecordDbCommandCreateAddParameters(ByRef myDb As Microsoft.Practices.EnterpriseLibrary.Data.Database, myDbCommand As System.Data.Common.DbCommand, bIsInsert As Boolean)
 
         '

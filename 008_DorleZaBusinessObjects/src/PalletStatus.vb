@@ -247,10 +247,29 @@ Partial Public Class PalletStatus
         Returned = 12
         Proposed = 14
         Issued = 15
+        ' Names the callers use for the statuses above
+        Available = Instore
+        InStorage = Instore
+        Shipped = Despatched
+        InstorePallet = Instore
+        PalletPacked = Packed
+        ReturnedDockDoor = Returned
+        Received = Inbound
+        PartialDispatched = 17 ' as DorleZaConstants.PalletStatusIndex.PartDispatch
+        DespatchedInProgress = 22 'value not given by any caller
+        DespatchBaled = 23 'value not given by any caller
+    End Enum
+
+    ''' <summary>PalletStatusIndex under the names that some callers use.</summary>
+    Public Enum Status As Integer
+        Instore = PalletStatusIndex.Instore
+        Allocated = PalletStatusIndex.Allocated
+        Done = PalletStatusIndex.Despatched
+        Removed = PalletStatusIndex.Deleted
     End Enum
 
     Public Shared Function GetPalletStatusEnumDescription(status As PalletStatus.PalletStatusIndex) As String
-        Return Util.ConvertPascalCase(status.EnumDescription())
+        Return Torvovia.Core.Util.ConvertPascalCase(status.EnumDescription())
     End Function
 
 #End Region

@@ -23,6 +23,7 @@ Imports DorleZa.Interfaces
     Public Const TABLE_NAME As String = "[dbo].[PalletType]"
 
     Private Const ConcurrencyErrorMessage As String = "This record has been modified by another user."
+    Private Const ConcurTimeStampFieldName As String = FieldNames.ConcurTimeStamp
     Private Const LIST_SQL As String = "SELECT PalletTypeID, PalletTypeCode As [Pallet Type Code], PalletTypeDescription As [Pallet Type Description] FROM [dbo].[PalletType]"
     Private Const LIST_SQL_ORDER_BY As String = " ORDER BY PalletTypeDescription"
 #End Region

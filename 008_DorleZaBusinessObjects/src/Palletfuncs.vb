@@ -59,7 +59,7 @@ Partial Public Class Pallet
 
             ' palletId is passed by reference, so the caller keeps whatever value it holds
             ' here even if the transaction is later rolled back.
-            If Not CreateNewPallet(palletTypeId, errorString, palletId, PalletStatus.PalletStatusIndex.Active, -1, oTran, facilityId, "", "", "", alternatePalletNumber, -1, "", False) Then
+            If Not CreateNewPallet(palletTypeId, errorString, palletId, PalletStatus.PalletStatusIndex.Instore, -1, oTran, facilityId, "", "", "", alternatePalletNumber, -1, "", False) Then
                 Throw New ApplicationException(errorString)
             End If
             result = New MethodResult(IMethodResult.MethodResultStatus.Success)
@@ -97,7 +97,7 @@ Partial Public Class Pallet
                     Case Is = OrderType.OrderTypeIndex.stock
                         'For Stock the pallet moves to the despatch location
                         .FacilityId = -1
-                        .PalletStatusId = PalletStatus.PalletStatusIndex.InStorage
+                        .PalletStatusId = PalletStatus.PalletStatusIndex.Instore
                         .CustomerId = despatchRecord.Order.CustomerId
 
                     Case Is = OrderType.OrderTypeIndex.Purchase
@@ -107,7 +107,7 @@ Partial Public Class Pallet
                         ' order's facility and keeps its status. Transfer below does the same,
                         ' but sets the order's customer where purchase clears it.
                         If useTransitStatus Then
-                            .PalletStatusId = PalletStatus.PalletStatusIndex.AtThirdPartyLocation
+                            .PalletStatusId = PalletStatus.PalletStatusIndex.InTransit
                             .FacilityId = palletRecord.FacilityId
                         Else
                             .FacilityId = despatchRecord.Order.FacilityId
@@ -115,7 +115,7 @@ Partial Public Class Pallet
                         End If
                     Case Is = OrderType.OrderTypeIndex.Transfer
                         If useTransitStatus Then
-                            .PalletStatusId = PalletStatus.PalletStatusIndex.AtThirdPartyLocation
+                            .PalletStatusId = PalletStatus.PalletStatusIndex.InTransit
                             .FacilityId = palletRecord.FacilityId
                         Else
                             .FacilityId = despatchRecord.Order.FacilityId
@@ -137,7 +137,7 @@ Partial Public Class Pallet
                 Dim orderLines = despatchRecord.Order.OrderLines
                 If useSplitPricing Then
                     'Need to match original orderline and then move remainder into new orderline
-                    For Each sameLinesGroup In newPalletDt.AsEnumerable.GroupBy(Function(p) New With {.ProductId = CInt(p.Item(productIdIndex)), .SupplierId = CInt(p.Item(ProductSupplierIdIndex)), .PackDate = CDate(p.Item("PackedDate")), .Price = p.NzDec("Price")})
+                    For Each sameLinesGroup In newPalletDt.AsEnumerable.GroupBy(Function(p) New With {.ProductId = CInt(p.Item(productIdIndex)), .SupplierId = CInt(p.Item("SupplierID")), .PackDate = CDate(p.Item("PackedDate")), .Price = p.NzDec("Price")})
 
                         Dim hasMatchedOrderLine As Boolean = False
                         Dim matchedOrderLine As IAllocationOrderLine = Nothing
@@ -181,7 +181,7 @@ Partial Public Class Pallet
                         newPalletDt.Columns.Add("OrderLineID", GetType(Integer))
                     End If
                     'New Code to allocate
-                    For Each sameLinesGroup In newPalletDt.AsEnumerable.GroupBy(Function(p) New With {.ProductId = CInt(p.Item(productIdIndex)), .SupplierId = CInt(p.Item(ProductSupplierIdIndex)), .PackDate = CDate(p.Item("PackedDate"))})
+                    For Each sameLinesGroup In newPalletDt.AsEnumerable.GroupBy(Function(p) New With {.ProductId = CInt(p.Item(productIdIndex)), .SupplierId = CInt(p.Item("SupplierID")), .PackDate = CDate(p.Item("PackedDate"))})
 
                         Dim hasMatchedOrderLine As Boolean = False
                         Dim matchedOrderLine As IAllocationOrderLine = Nothing
@@ -237,9 +237,9 @@ Partial Public Class Pallet
                         ' A pack is tied to the first row with the same product, quantity,
                         ' supplier and pack date, plus price under split pricing. If two rows
                         ' share these values, both packs go to the first row's order line.
-                        matchedRow = (From ndr In newPalletDt Where ndr.Item(productIdIndex) = partPack.ProductId AndAlso ndr.Item(quantityIndex) = partPack.Quantity AndAlso ndr.Item(ProductSupplierIdIndex) = partPack.Batch.Planting.SupplierModule.SupplierId AndAlso ndr.Item("PackedDate") = partPack.PackedOnDate AndAlso ndr.NzDec("Price") = partPack.Price).FirstOrDefault
+                        matchedRow = (From ndr In newPalletDt Where ndr.Item(productIdIndex) = partPack.ProductId AndAlso ndr.Item(quantityIndex) = partPack.Quantity AndAlso ndr.Item("SupplierID") = partPack.Batch.Planting.SupplierModule.SupplierId AndAlso ndr.Item("PackedDate") = partPack.PackedOnDate AndAlso ndr.NzDec("Price") = partPack.Price).FirstOrDefault
                     Else
-                        matchedRow = (From ndr In newPalletDt Where ndr.Item(productIdIndex) = partPack.ProductId AndAlso ndr.Item(quantityIndex) = partPack.Quantity AndAlso ndr.Item(ProductSupplierIdIndex) = partPack.Batch.Planting.SupplierModule.SupplierId AndAlso ndr.Item("PackedDate") = partPack.PackedOnDate).FirstOrDefault
+                        matchedRow = (From ndr In newPalletDt Where ndr.Item(productIdIndex) = partPack.ProductId AndAlso ndr.Item(quantityIndex) = partPack.Quantity AndAlso ndr.Item("SupplierID") = partPack.Batch.Planting.SupplierModule.SupplierId AndAlso ndr.Item("PackedDate") = partPack.PackedOnDate).FirstOrDefault
                     End If
 
                     If matchedRow Is Nothing Then
@@ -409,14 +409,14 @@ Partial Public Class Pallet
                                 Case Is = OrderType.OrderTypeIndex.Stock
                                     'For Stock the pallet moves to the despatch location
                                     .FacilityId = -1
-                                    .PalletStatusId = PalletStatus.PalletStatusIndex.InStorage
+                                    .PalletStatusId = PalletStatus.PalletStatusIndex.Instore
                                     .CustomerId = despatchRecord.Order.CustomerId
 
                                 Case Is = OrderType.OrderTypeIndex.Purchase
 
                                     .customerId = -1
                                     If useTransitStatus Then
-                                        .PalletStatusId = PalletStatus.PalletStatusIndex.AtThirdPartyLocation
+                                        .PalletStatusId = PalletStatus.PalletStatusIndex.InTransit
                                         .FacilityId = palletRecord.FacilityId
                                     Else
                                         .FacilityId = despatchRecord.Order.FacilityId
@@ -424,7 +424,7 @@ Partial Public Class Pallet
                                     End If
                                 Case Is = OrderType.OrderTypeIndex.Transfer
                                     If useTransitStatus Then
-                                        .PalletStatusId = PalletStatus.PalletStatusIndex.AtThirdPartyLocation
+                                        .PalletStatusId = PalletStatus.PalletStatusIndex.InTransit
                                         .FacilityId = palletRecord.FacilityId
                                     Else
                                         .FacilityId = despatchRecord.Order.FacilityId
@@ -436,7 +436,7 @@ Partial Public Class Pallet
                         Case Is = TransTypeIndex.TrolleyDespatchReversal
 
                             ' Customer is left unset on reversal.
-                            .PalletStatusId = PalletStatus.PalletStatusIndex.Active
+                            .PalletStatusId = PalletStatus.PalletStatusIndex.Instore
                             .FacilityId = despatchRecord.SourceFacilityId
                             .DespatchId = despatchid
                     End Select

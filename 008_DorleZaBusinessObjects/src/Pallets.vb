@@ -24,7 +24,8 @@ Partial Public Class Pallet : Inherits BaseBusinessClass : Implements IBulkTrans
 		Optional skipQuantityValidation As Boolean = False,
 		Optional ByVal isPartDispatch As Boolean = False,
 		Optional ByVal deviceName As String = "",
-		Optional ByVal isPartUndispatch As Boolean = False) As Boolean
+		Optional ByVal isPartUndispatch As Boolean = False,
+		Optional ByVal transType As DorleZaConstants.TransTypeIndex = DorleZaConstants.TransTypeIndex.PalletisePack) As Boolean
 
 		Dim tm As TransactionManager = Nothing
 		Dim myDbConnection As DbConnection = Nothing
@@ -60,7 +61,7 @@ Partial Public Class Pallet : Inherits BaseBusinessClass : Implements IBulkTrans
 
 			If newTransHeader = True Then
 				tm = New TransactionManager(SysArgs, myDbTransaction) With {.UseBulkMethods = useBulkMethods}
-				myTransHeader = tm.CreateTransHeader(DorleZaConstants.TransTypeIndex.PalletisePack, deviceName)
+				myTransHeader = tm.CreateTransHeader(transType, deviceName)
 			End If
 
 
@@ -141,11 +142,11 @@ Partial Public Class Pallet : Inherits BaseBusinessClass : Implements IBulkTrans
 			' {0} and {1} are filled per pack with the pack's lookup value and status through
 			' String.Format.
 			Dim packStatusErrorMessage As String = "Pack {0} is currently {1}"
-			palletStatii.Add(PalletStatus.PalletStatusIndex.Palletised)
+			palletStatii.Add(PalletStatus.PalletStatusIndex.Instore)
 			packstatii.Add(PackStatus.PackStatusIndex.Palletised)
 			palletStatii.Add(PalletStatus.PalletStatusIndex.InStore)
 			packstatii.Add(PackStatus.PackStatusIndex.InStore)
-			palletStatii.Add(PalletStatus.PalletStatusIndex.Dispatched)
+			palletStatii.Add(PalletStatus.PalletStatusIndex.Despatched)
 			packstatii.Add(PackStatus.PackStatusIndex.Dispatched)
 			If overrideInstoreStatusValidation Then
 				palletStatii.Add(PalletStatus.PalletStatusIndex.Received)

@@ -1769,7 +1769,7 @@ Public Class PaymentAccountOperationalCost
                 Dim updates As New BulkUpdateField("RequiresCostRecalculation", True)
 
                 Dim filter = New DespatchProductSummary.FilterArguments()
-                filter("=") = batch.ToList()
+                filter.PaymentAccountIds("=") = batch.ToList()
 
                 Dim update As New DespatchProductSummary(sysArgs, tran)
                 ' ThrowIfError turns a failed batch into an exception, which the Catch returns

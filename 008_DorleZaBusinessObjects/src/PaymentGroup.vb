@@ -25,6 +25,7 @@ Public Class PaymentGroup
     Public SkipDbUniquesness As Boolean
 
     Private Const ConcurrencyErrorMessage As String = "This record has been modified by another user."
+    Private Const ConcurTimeStampField As String = FieldNames.ConcurTimeStamp
 
     ''' <summary>
     ''' The aliases with spaces become grid column headers; the id keeps its column name.

@@ -14,6 +14,8 @@ Public Class PaymentMethod
     Public Const DISPLAY_FIELDNAME As String = "PaymentMethodDescription"
     Public Const ClassNameToText As String = "Payment Method"
     Public Const TABLE_NAME As String = "[dbo].[PaymentMethod]"
+    Public Const PerKgPacked As Integer = DorleZa.Interfaces.DorleZaConstants.PaymentMethodIndex.KG
+    Public Const PerUnitPacked As Integer = DorleZa.Interfaces.DorleZaConstants.PaymentMethodIndex.Unit
     Public SkipDbUniquesness As Boolean
 
 #End Region
@@ -563,7 +565,7 @@ Public Class PaymentMethod
     Public Overloads Overrides Function SaveRecord(ByVal broadCastEvents As Boolean) As IMethodResult
 
         Dim methodResult As IMethodResult = New MethodResult
-        Dim action As zalbeRexAction
+        Dim action As IObjectEvents.zalbeRexAction
 
         If mbIsNew Then
             action = IObjectEvents.zalbeRexAction.Add

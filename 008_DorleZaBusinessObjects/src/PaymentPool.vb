@@ -1300,6 +1300,7 @@ Public Class PaymentPool
   End Function
 
   Private Const ConcurrencyErrorMessage As String = "This record has been modified by another user."
+  Private Const ConcurTimeStampFieldName As String = FieldNames.ConcurTimeStamp
 
   ''' <summary>
   ''' The code must be unique within a payment run, not counting this record's own id.
@@ -2681,7 +2682,7 @@ Public Class PaymentPool
     With filterArgs
       .Id("<>") = -1
       .AddParameter(PaymentRun.TableName, "PaymentRunStatusID", DbType.Int32,
-                       (New Integer() {PaymentRun.PaymentRunStatus.Holding, PaymentRun.PaymentRunStatus.Closed}).ToList(),
+                       (New Integer() {PaymentRunStatus.PaymentRunStatusIndex.Holding, PaymentRunStatus.PaymentRunStatusIndex.Closed}).ToList(),
                        "<>")
     End With
 

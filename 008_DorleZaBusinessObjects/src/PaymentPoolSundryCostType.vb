@@ -930,7 +930,7 @@ Partial Public Class PaymentPoolSundryCostType
                     objResult = New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
                     If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then 'must hack a constant value to reference this error number
-                        Return New MethodResult(CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
+                        Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     objResult = New MethodResult("Error Deleting 'Payment Pool Sundry Cost Type' Record: " & ex.Message, ex)
                 End Try

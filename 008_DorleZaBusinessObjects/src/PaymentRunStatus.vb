@@ -1186,6 +1186,8 @@ Public Class PaymentRunStatus
         Processed = 3
         Future = 4
         Finalised = 5
+        Holding = AwaitingProcessing
+        Closed = Finalised
     End Enum
     Public Class FieldNames
         ''' <summary>

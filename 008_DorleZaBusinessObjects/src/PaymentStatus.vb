@@ -585,7 +585,7 @@ Public Overrides Property ConcurTimeStamp() As Byte()
 
   Public Overloads Function GetIdByCode(ByVal value As Integer) As Integer
 
-    Return MyBase.GetPrimaryKeyIdByCode(Of Integer)(value)
+    Return MyBase.GetIdByCode(Of Integer)(value)
 
   End Function
 

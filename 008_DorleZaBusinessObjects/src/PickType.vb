@@ -28,6 +28,7 @@ Public Class PickType
     ''' fails.
     ''' </summary>
     Const ConcurrencyErrorMessage As String = "This record has been modified by another user."
+    Private Const ConcurTimeStampFieldName As String = FieldNames.ConcurTimeStamp
 
     Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
         Return New FilterArguments()

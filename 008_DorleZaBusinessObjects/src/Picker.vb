@@ -2208,7 +2208,7 @@ Public Class Picker
 
 	    Public Property ConcurTimeStamp(Optional ByVal arithOperator As String = "=") As Byte()
             Get
-                Return GetFilterValue(TABLE_NAME, "ConcurTimeStamp", Nothing)
+                Return GetFilterValue(Of Byte())(TABLE_NAME, "ConcurTimeStamp", Nothing)
             End Get
             Set(value As Byte())
                 SetFilter(TABLE_NAME, "ConcurTimeStamp", DbType.Binary, value, arithOperator)

@@ -733,7 +733,7 @@ Public Class PlantingStatus
 
         If value.Equals(0) Then
             ' ClassNameAsWords, set in NewCommon, supplies the readable name in this message.
-            Return New MethodResult(MethodResult.MethodResultStatus.Failed, String.Concat("Unable to delete ", ClassNameAsWords, " & record where PlantingStatusId has not been specified."))
+            Return New MethodResult(MethodResultStatus.Failed, String.Concat("Unable to delete ", ClassNameAsWords, " & record where PlantingStatusId has not been specified."))
         End If
 
         Dim methodResult As IMethodResult

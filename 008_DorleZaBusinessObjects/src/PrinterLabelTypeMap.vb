@@ -899,7 +899,7 @@ Imports Torvovia.Core
         ' mapped to the column names used by the list.
         Dim uniqueFields As String() = New String() {FieldNames.LabelTypeId, FieldNames.Workstation}
         uniqueFields = GetMappedFieldNames(uniqueFields)
-        Return Torvovia.Core.IsRecordUniqueInDataTable(datTable, row, uniqueFields)
+        Return Torvovia.Core.Data.IsRecordUniqueInDataTable(datTable, row, uniqueFields)
     End Function
 
     Public Overrides Function FetchList(ByVal filterArgs As IFilterArguments) As Object

@@ -824,7 +824,7 @@ Public Class PrintingAreaDisplayMode
 
         Dim sSelectSql As String = "SELECT  PrintingAreaDisplayModeId, PrintingAreaDisplayModeCode, PrintingAreaDisplayModeDescription, DeletedDate, CreatedDateTime, ConcurTimeStamp FROM [dbo].[PrintingAreaDisplayMode]"
         Dim sOrderBySql As String = String.Empty
-        Using myDbCommand As IDbCommand = CreateCommand(mDb, mDbTransaction, filterArgs, sSelectSql, sOrderBySql)
+        Using myDbCommand As System.Data.Common.DbCommand = CreateCommand(mDb, mDbTransaction, filterArgs, sSelectSql, sOrderBySql)
             datTable = ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
         End Using
 
@@ -863,7 +863,7 @@ Public Class PrintingAreaDisplayMode
                 End Select
 
                 sWhereSql = CreateWhereFromArrayList(filterArgs)
-                Using myDbCommand As IDbCommand = CreateCommand(mDb, mDbTransaction, filterArgs, sSelectSql, sWhereSql, sOrderBySql, sGroupBySql)
+                Using myDbCommand As System.Data.Common.DbCommand = CreateCommand(mDb, mDbTransaction, filterArgs, sSelectSql, sWhereSql, sOrderBySql, sGroupBySql)
                     Return ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
                 End Using
         End Select
@@ -1017,7 +1017,7 @@ Public Class PrintingAreaDisplayMode
 
         Dim sSelectSql As String = "SELECT  PrintingAreaDisplayModeId, PrintingAreaDisplayModeCode, PrintingAreaDisplayModeDescription, DeletedDate, CreatedDateTime, ConcurTimeStamp FROM [dbo].[PrintingAreaDisplayMode]"
         Dim sOrderBySql As String = String.Empty
-        Using myDbCommand As IDbCommand = CreateCommand(mDb, mDbTransaction, filterArgs, sSelectSql, sOrderBySql)
+        Using myDbCommand As System.Data.Common.DbCommand = CreateCommand(mDb, mDbTransaction, filterArgs, sSelectSql, sOrderBySql)
             datTable = ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
         End Using
 

@@ -268,7 +268,7 @@ Imports Torvovia.Interfaces
 
     Public Overrides Function ToString() As String
 
-        Return MyBase.UniqueDescription
+        Return Me.UniqueDescription
 
     End Function
 

@@ -36,6 +36,8 @@ Partial Public Class ProcessStatus
         Undefined = 0
         Pending = 1
         InProgress = 2
+        Queued = Pending
+        Waiting = Pending
     End Enum
 
 #Region "Filter Arguments"

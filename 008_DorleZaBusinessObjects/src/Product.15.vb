@@ -130,12 +130,12 @@ Partial Public Class Product
             ' Mix Count, and Mix Count is allowed only on sub products. This check runs only
             ' once a relation type is chosen, so a zero relation type reports just the
             ' missing-type error.
-            If Me.ProductRelationTypeId = ProductRelationTypeEnum.SubProduct Then
-                If Me.OrderUnitTypeId <> OrderUnitTypeEnum.MixCount Then
+            If Me.ProductRelationTypeId = ProductRelationType.ProductRelationTypeIndex.SubProduct Then
+                If Me.OrderUnitTypeId <> OrderUnitType.OrderUnitTypeIndex.MixCount Then
                     oErrors.Add(New Torvovia.Core.ValidateRecordResult(NameOf(OrderUnitTypeId), "Order Unit Type must be Mix Count for Sub Products."))
                 End If
             Else
-                If Me.OrderUnitTypeId = OrderUnitTypeEnum.MixCount Then
+                If Me.OrderUnitTypeId = OrderUnitType.OrderUnitTypeIndex.MixCount Then
                     oErrors.Add(New Torvovia.Core.ValidateRecordResult(NameOf(OrderUnitTypeId), "Only Sub Products can have Mix Count Order Unit Type."))
                 End If
             End If
@@ -146,7 +146,7 @@ Partial Public Class Product
         ' even though it is present.
         If Me.AccountingBranchId > 0 Then
             Dim acb As AccountingBranch = AccountingBranch
-            If acb.AccountingCodeTypeId <> AccountingCodeTypeEnum.Product Then
+            If acb.AccountingCodeTypeId <> AccountingBranch.AccountingCodeTypeIndex.ProductAccount Then
                 oErrors.Add(New Torvovia.Core.ValidateRecordResult(NameOf(Me.AccountingBranchId), $"Accounting Branch {acb.AccountingBranchCode} is not a product account code type."))
             End If
         End If
@@ -155,7 +155,7 @@ Partial Public Class Product
         ' type instead of Product.
         If Me.AccountingSubBranchId > 0 Then
             Dim acb As AccountingBranch = AccountingSubBranch
-            If acb.AccountingCodeTypeId <> AccountingCodeTypeEnum.ProductSubAccountCode Then
+            If acb.AccountingCodeTypeId <> AccountingBranch.AccountingCodeTypeIndex.ProductSubAccount Then
                 oErrors.Add(New Torvovia.Core.ValidateRecordResult(NameOf(Me.AccountingSubBranchId), $"Accounting Sub Branch {acb.AccountingBranchCode} is not a product sub account code type."))
             End If
         End If

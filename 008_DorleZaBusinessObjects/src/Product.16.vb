@@ -171,7 +171,7 @@ Partial Public Class Product
         Dim groupBy As String = String.Empty
 
         Dim where As String = CreateWhereFromArrayList(filterArgs)
-        Return (From dr In FetchList(filterArgs, sql, where, groupBy, orderBy) Select dr.NzInt("ProductId")).ToList
+        Return (From dr In CType(FetchList(filterArgs, sql, where, groupBy, orderBy), DataTable).AsEnumerable Select dr.NzInt("ProductId")).ToList
 
     End Function
 
@@ -193,7 +193,7 @@ Partial Public Class Product
         Dim groupBy As String = String.Empty
 
         Dim where As String = CreateWhereFromArrayList(filterArgs)
-        Return (From dr In FetchList(filterArgs, sql, where, groupBy, orderBy) Select dr.NzInt("ProductId")).ToList
+        Return (From dr In CType(FetchList(filterArgs, sql, where, groupBy, orderBy), DataTable).AsEnumerable Select dr.NzInt("ProductId")).ToList
     End Function
 
 #Region "FilterArguments Class"
@@ -573,6 +573,15 @@ Partial Public Class Product
                 SetFilter(Product.TABLE_NAME, "ShowSize", DbType.Boolean, value, arithOperator)
             End Set
         End Property
+
+        ''' <summary>
+        ''' Sets the filter property that the lambda names, e.g. SetField(Function(f) f.Id, "&gt;", 0).
+        ''' </summary>
+        Public Sub SetField(Of T)(ByVal field As System.Linq.Expressions.Expression(Of Func(Of FilterArguments, T)), ByVal arithOperator As String, ByVal value As Object)
+            Dim getter As System.Linq.Expressions.MethodCallExpression = TryCast(field.Body, System.Linq.Expressions.MethodCallExpression)
+            Dim name As String = If(getter IsNot Nothing, getter.Method.Name.Substring(4), DirectCast(field.Body, System.Linq.Expressions.MemberExpression).Member.Name)
+            CallByName(Me, name, CallType.Let, arithOperator, value)
+        End Sub
 
 #End Region
 

@@ -231,7 +231,7 @@ Partial Public Class Product
                 externalMapFilterArgs.ExternalMappingCode = productToMatch.ExternalProductCode
                 ' The mapping lookup is limited by weight only when despatching by weight, the
                 ' same as the product lookup above.
-                If despatchProductByWeight Then externalMapFilterArgs.AddParameter(TABLE_NAME, ProductExternalMapping.FieldNames.Weight, DbType.[Decimal], productToMatch.Weight, "=")
+                If despatchProductByWeight Then externalMapFilterArgs.AddParameter(TABLE_NAME, FieldNames.Weight, DbType.[Decimal], productToMatch.Weight, "=")
 
                 mappedProductIds = New HashSet(Of Integer)(.ListAsDataTable(externalMapFilterArgs).AsEnumerable().Select(Function(dr) CInt(dr("ProductId"))))
             End With

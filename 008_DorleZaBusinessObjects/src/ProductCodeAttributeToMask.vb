@@ -29,6 +29,7 @@ Public Class ProductCodeAttributeToMask
     Public Const TABLE_NAME As String = "[dbo].[ProductCodeAttributeToMask]"
 
     Private Const ConcurrencyErrorMessage As String = "This record has been modified by another user."
+    Private Const ConcurTimeStampFieldName As String = FieldNames.ConcurTimeStamp
     Private Const LIST_SQL As String = "SELECT ProductCodeAttributeToMaskId, ProductCodeAttributeId As [Product Code Attribute] FROM [dbo].[ProductCodeAttributeToMask]"
     Private Const LIST_SQL_ORDER_BY As String = " ORDER BY ProductCodeAttributeId"
 

@@ -466,7 +466,7 @@ Public Overrides Sub Clone()
         Case ISystemArguments.ClientTypeIndex.WCF_CLIENT, ISystemArguments.ClientTypeIndex.ASMX_CLIENT
           Dim deleteResult As New MethodResult
           If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, deleteResult.ErrorMessage) Then
-            If broadCastEvents Then Me.Broadcast(objAction:=IObjectEvents.zalbeRexAction.delete, objID:=Me.ID)
+            If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.delete, Me.ID)
             deleteResult.Result = IMethodResult.MethodResultStatus.Successful
           Else
             deleteResult.Result = IMethodResult.MethodResultStatus.ErrorDuringProcessing
@@ -506,7 +506,7 @@ Public Overrides Sub Clone()
             End Using
             Me.RecordIsDeleted = True
             DeleteRecordAudit()
-            If broadCastEvents Then Me.Broadcast(objAction:=IObjectEvents.zalbeRexAction.delete, objID:=value)
+            If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.delete, value)
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
           Catch ex As Exception
             If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then

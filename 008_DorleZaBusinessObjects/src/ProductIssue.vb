@@ -23,6 +23,7 @@ Public Class ProductIssue
     Public Const TABLE_NAME As String = "[dbo].[ProductIssue]"
 
     Private Const ConcurrencyErrorMessage As String = "This record has been modified by another user."
+    Private Const ConcurTimeStampColumnName As String = FieldNames.ConcurTimeStamp
 
     ''' <summary>
     ''' The alias with spaces becomes the column caption in list grids.
@@ -1632,7 +1633,7 @@ Public Class ProductIssue
     Public Overrides Sub ReActivateRecord(ByVal value As Object)
 
         'CHECK FOR WHETHER RECORD HAS A DELETED DATE
-        If Me.DeletedDateColumnName.Length = 0 Then Exit Sub
+        If Me.DeletedDateFieldName.Length = 0 Then Exit Sub
 
         'open the specified record
         Dim rParent As New ProductIssue(mSysArgs, mDbTransaction)

@@ -31,7 +31,7 @@ Public Class ProductIssueHelper
         pil.ClearProductIssuePackPILs(packsArguments, productIssueId)
 
         pil.EnforceDelete = True
-        pil.DeleteRecordsByProductIssueId(productIssueId)
+        pil.DeleteRecordsByProductIssueId(productIssueId, False, True)
 
         ' One line is written per product. An issue with no packs left ends with no lines at all.
         For Each rowGroup In (From x In packsTable Group By Key = x("ProductId") Into Group)
@@ -299,7 +299,7 @@ Public Class ProductIssueHelper
         Dim errorMessage As String = ""
 
         'if there is no weight, quit
-        If (SourcePallet(sysArgs, sourcePalletId)(False) - weightToAllocate) <= 0 Then Return result
+        If (SourcePallet(sysArgs, sourcePalletId).PackWeight(False) - weightToAllocate) <= 0 Then Return result
         ' Reaching here means the source value minus the requested weight is above zero. Otherwise
         ' Successful is returned with no pallet created and newPalletId left as passed.
         newPalletId = 0
@@ -366,12 +366,12 @@ Public Class ProductIssueHelper
                         tranMan.UseBulkMethods = True
                         transHeader = tranMan.CreateTransHeader(DorleZaConstants.TransTypeIndex.AdjustPack)
                         newPallet.FacilityId = SourcePallet(sysArgs, sourcePalletId, transAction).FacilityId
-                        ' With processMove:=False the move is only recorded on transHeader, and
-                        ' nothing is written until Process runs below. The new pallet takes the
-                        ' source facility before the move.
+                        ' Given transHeader, the move is only recorded on it, and nothing is
+                        ' written until Process runs below. The new pallet takes the source
+                        ' facility before the move.
                         If Not newPallet.MovePacksToPallet(newPallet.LookupField, {newPackLookupField}.ToList, errorMessage,
-                                                           dbTrans:=transAction, transHead:=transHeader, processMove:=False,
-                                                           move:=True, transactionTypeId:=DorleZaConstants.TransTypeIndex.SplitPack) Then
+                                                           myDbTransaction:=transAction, myTransHeader:=transHeader,
+                                                           transType:=DorleZaConstants.TransTypeIndex.SplitPack) Then
                             Throw New ApplicationException(errorMessage)
                         End If
 
@@ -506,8 +506,8 @@ Public Class ProductIssueHelper
                 newPallet.OpenRecord(newPalletId)
                 ' Moves are only recorded on transHeader here. Process below writes them, and then
                 ' the pallet is moved to the issue facility, all before commit.
-                If Not newPallet.MovePacksToPallet(newPallet.LookupField, packsToMove, errorMessage, dbTrans:=transAction, transHead:=transHeader, processMove:=False,
-                                                   move:=True, transactionTypeId:=DorleZaConstants.TransTypeIndex.SplitPack) Then
+                If Not newPallet.MovePacksToPallet(newPallet.LookupField, packsToMove, errorMessage, myDbTransaction:=transAction, myTransHeader:=transHeader,
+                                                   transType:=DorleZaConstants.TransTypeIndex.SplitPack) Then
                     Throw New ApplicationException(errorMessage)
                 End If
                 Dim transactionPackage As New TransactionManagerProcessObjects(sysArgs, transAction, transHeader)

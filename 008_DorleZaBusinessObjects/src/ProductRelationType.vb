@@ -20,6 +20,7 @@ Public Class ProductRelationType
     Public Const TABLE_NAME As String = "[dbo].[ProductRelationType]"
     Public Const DISPLAY_FIELDNAME As String = "Description"
     Public Const ClassNameToText As String = "Product Relation Type"
+    Public Const SubProduct As Integer = ProductRelationTypeIndex.SubProduct
 
     ' Skip Check for Uniquensss
     Public SkipDbUniquesness As Boolean

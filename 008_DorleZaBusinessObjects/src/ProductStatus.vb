@@ -23,6 +23,16 @@ Public Class ProductStatus : Inherits BaseBusinessClass
     ''' </summary>
     Private Const LIST_SQL_ORDER_BY As String = " ORDER BY ProductStatusDescription"
 
+    ''' <summary>
+    ''' ProductStatusId values of inwards bins, bin lines and inwards transactions (values not given by any caller).
+    ''' </summary>
+    Public Enum ProductStatusIndex
+        AwaitingReceipt = 1
+        Received = 2
+        Tipped = 3
+        Deleted = 4
+    End Enum
+
     Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
         Return New FilterArguments
     End Function

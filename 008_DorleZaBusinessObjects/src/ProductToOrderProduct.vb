@@ -24,6 +24,7 @@ Public Class ProductToOrderProduct
 	Public Const ClassNameToText As String = "Product To Order Product"
 
    Public Const TABLE_NAME As String = "[dbo].[ProductToOrderProduct]"
+   Public Const ORDERPRODUCTID_FIELD As String = FieldNames.OrderProductId
 
 	'Data Object References
 	Private _product As Product
@@ -778,7 +779,7 @@ Public Class ProductToOrderProduct
      End Select
 
      ' Indicate that nothing is wrong
-     Return New ValidateRecordResult(String.Empty)
+     Return New ValidateRecordResult(String.Empty, String.Empty)
 
    End Function
 

@@ -2453,7 +2453,7 @@ Public Function FetchListAsDistinctBatches(ByVal filterArgs As IFilterArguments,
   End If
   ' The WHERE text is passed as the where argument, so it is appended after the whole CTE query
   ' and applies to the outer SELECT's columns.
-  Dim dat As DataTable = FetchList(filterArgs, SelectSQL, wherePostAddSql, orderBySql:=OrderBySQL, groupBySql:=GroupBySQL)
+  Dim dat As DataTable = FetchList(filterArgs, SelectSQL, wherePostAddSql, orderBySql:=OrderBySQL, groupByText:=GroupBySQL)
 
   'We can have more than one harvest date
   'so we me have to differentiate by batch and Harvest date
@@ -2468,7 +2468,7 @@ Public Function FetchListAsDistinctBatches(ByVal filterArgs As IFilterArguments,
   Else
     ' retDat is a schema-only clone of dat, so the new rows have the same four columns and none
     ' of the query's rows.
-    For Each batch In distinctBatches
+    For Each batch As Object In distinctBatches
       Dim datRow As DataRow = retDat.NewRow()
       datRow("BatchId") = batch.BatchId
       datRow("BatchCode") = batch.BatchCode

@@ -973,9 +973,7 @@ Public Class ProductionPlanToGrader
         Dim fa As FilterArguments = New FilterArguments
         fa.DeletedDate(">=") = deletedDate
         fa.ProductionPlanId("=") = value
-        ' This calls the base ListAsDataTable directly, so the client-type routing and
-        ' LIST_SQL of this class's override are not used.
-        Return MyBase.ListAsDataTable(fa)
+        Return Me.ListAsDataTable(fa)
     End Function
     Public Function ListAsProductionPlanToGradersByProductionPlanId(ByVal value As Integer, ByVal deletedDate As Date) As List(Of ProductionPlanToGrader)
         Dim fa As FilterArguments = New FilterArguments
@@ -1000,8 +998,7 @@ Public Class ProductionPlanToGrader
         Dim fa As FilterArguments = New FilterArguments
         fa.DeletedDate(">=") = deletedDate
         fa.GraderId("=") = value
-        ' Calls the base ListAsDataTable directly, as ListAsDataTableByProductionPlanId does.
-        Return MyBase.ListAsDataTable(fa)
+        Return Me.ListAsDataTable(fa)
     End Function
     Public Function ListAsProductionPlanToGradersByGraderId(ByVal value As Integer, ByVal deletedDate As Date) As List(Of ProductionPlanToGrader)
         Dim fa As FilterArguments = New FilterArguments
@@ -1024,8 +1021,7 @@ Public Class ProductionPlanToGrader
     Public Function ListAsDataTableByDeletedDate(ByVal value As Date) As System.Data.DataTable
         Dim fa As FilterArguments = New FilterArguments
         fa.DeletedDate(">=") = value
-        ' Calls the base ListAsDataTable directly, skipping this class's override.
-        Return MyBase.ListAsDataTable(fa)
+        Return Me.ListAsDataTable(fa)
     End Function
     Public Function ListAsProductionPlanToGradersByDeletedDate(ByVal value As Date) As List(Of ProductionPlanToGrader)
         Dim fa As FilterArguments = New FilterArguments

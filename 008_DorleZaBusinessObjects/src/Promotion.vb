@@ -677,7 +677,7 @@ Partial	 Public Class Promotion
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
                     ' On remote clients the provider receives ignoreWarnings and EnforceDelete and
                     ' carries out the whole delete.
-                    If broadCastEvents = True Then Broadcast(radDelete, ID)
+                    If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Removed, ID)
                     methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
                     methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Failure_Saving
@@ -735,7 +735,7 @@ Partial	 Public Class Promotion
                     RecordIsDeleted = True
                     DeleteRecordAudit()
 
-                    If broadCastEvents = True Then Broadcast(radDelete, value)
+                    If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Removed, value)
 
                     Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
 

@@ -1014,7 +1014,7 @@ Public Class ProrateChargeMethod
                 ' exclusion is added. The parameter is added to the caller's own filterArgs
                 ' object and stays there after the call.
                 If _IncludeNaInCombo = False Then
-                    If filterArgs.FilterParameters.Contains(FieldNames.ProrateChargeMethodId) = False Then
+                    If filterArgs.FilterParameters.Any(Function(p) p.FieldName = FieldNames.ProrateChargeMethodId) = False Then
                         filterArgs.FilterParameters.Add(New FilterParameter(TableName, FieldNames.ProrateChargeMethodId, DbType.Int32, CInt(ProrateChargeMethodIndex.NotApplicable), "<>"))
                     End If
                 End If

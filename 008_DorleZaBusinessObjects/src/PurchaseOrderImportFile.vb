@@ -78,6 +78,7 @@ Public Class PurchaseOrderImportFile
 
     Private _customer As Customer
     Private Const ConcurrencyErrorMessage As String = "This record has been modified by another user."
+    Private Const ConcurTimeStampFieldName As String = FieldNames.ConcurTimeStamp
 
     Public Overrides ReadOnly Property GenericUIEnabled() As Boolean
         Get

@@ -426,7 +426,7 @@ Public Class QualityManagerInterfaceFreshPlatform
             ' constructor, which only feeds _service.
             _httpClient.BaseAddress = New Uri(Registry.AppReg(_sysargs).FreshPlatformApiUrl)
 
-            Dim loginReq As New LoginRequest() With {.username = "qualityapiuser", .password = "<password>"}
+            Dim loginReq As New FreshPlatformApiCommunication.LoginRequest() With {.username = "qualityapiuser", .password = "<password>"}
             Dim loginPostResponse = Await _httpClient.PostAsync("api/Auth/login",
                                                                 New Net.Http.StringContent(JsonConvert.SerializeObject(loginReq),
                                                                                            System.Text.Encoding.UTF8, "application/json"))

@@ -87,7 +87,7 @@ Public Class RecordQualityManagerSample
         filterArgs.PackrunId("=") = packrunId
         If Not isNewQcLot Then filterArgs.PackrunQcLotId("=") = qcLotId
         filterArgs.PalletId("<>") = -1
-        Dim rows = New vw_PackrunQcLotPackSummary(_sysArgs).ListAsDataTable(filterArgs).AsEnumerable()
+        Dim rows = New vw_PackrunQcLotPackSummary(_sysArgs, Nothing).ListAsDataTable(filterArgs).AsEnumerable()
         ' The view can return several rows per pallet, so IDs are made distinct to process
         ' each pallet once.
         Dim palletIds As List(Of Integer) = rows.Select(Function(row) row.NzInt("PalletId")).Distinct().ToList

@@ -544,10 +544,28 @@ Partial Public Class ReportDataFactory
                 ' ISOWeek, so a late-December pack date in ISO week 1 still gives 12. The
                 ' month number is stored as text in the String column.
                 i3("ISOMonth") = CDate(i3("PackedOnDate")).Month
-                i3("ISOYear") = CDate(i3("PackedOnDate")).ToISOYear
+                i3("ISOYear") = ISODate.ToISOYear(CDate(i3("PackedOnDate")))
             Next
             GetPalletReportDataSourceV2 = palletReportFilteredData
         End Using
     End Function
+
+    ''' <summary>
+    ''' The pallet-level share of one unit for each row of a pallet (see GetPalletReportDataSourceV2).
+    ''' </summary>
+    Private Class PallQty
+        Public pqva As Decimal
+
+        Public Sub New(ByVal previous As PallQty)
+            If previous IsNot Nothing Then Me.pqva = previous.pqva
+        End Sub
+
+        ''' <summary>
+        ''' Keeps the row's PackQuantity in step with the share set in PackQuantityTotal.
+        ''' </summary>
+        Public Sub adjustPQ(ByVal dr As DataRow)
+            dr("PackQuantity") = dr("PackQuantityTotal")
+        End Sub
+    End Class
 
 End Class

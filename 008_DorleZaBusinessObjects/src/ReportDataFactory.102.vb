@@ -326,12 +326,12 @@ Partial Public Class ReportDataFactory
 
 
         ''' <summary>
-        ''' This is a tri-state filter that reads back as YesNoAnyState.NoValue when unset. As
+        ''' This is a tri-state filter that reads back as YesNoAnyState.Any when unset. As
         ''' with the other properties, the getter ignores arithOperator.
         ''' </summary>
         Public Property InwardsProduct(Optional ByVal arithOperator As String = "=") As YesNoAnyState
             Get
-                Return GetFilterValue(Of YesNoAnyState)(ViewTableName, "InwardsProduct", YesNoAnyState.NoValue)
+                Return GetFilterValue(Of YesNoAnyState)(ViewTableName, "InwardsProduct", YesNoAnyState.Any)
             End Get
             Set(ByVal value As YesNoAnyState)
                 ' This goes through SetYesNoAnyStateFilter, so no DbType or parameter name is

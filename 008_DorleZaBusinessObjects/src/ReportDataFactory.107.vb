@@ -119,7 +119,7 @@ Partial Public Class ReportDataFactory
                 ' the list again, so keep the result rather than reading the property repeatedly.
                 If mSysArgs Is Nothing Then Return Nothing
 
-                Return New Models.Product(mSysArgs).FetchListForComboControl()
+                Return New Product(mSysArgs).FetchListForComboControl()
             End Get
         End Property
 
@@ -195,7 +195,7 @@ Partial Public Class ReportDataFactory
             Get
                 If mSysArgs Is Nothing Then Return Nothing
 
-                Return New Models.OrderType(mSysArgs).FetchListForComboControl()
+                Return New OrderType(mSysArgs).FetchListForComboControl()
             End Get
         End Property
 
@@ -268,7 +268,7 @@ Partial Public Class ReportDataFactory
             Get
                 If mSysArgs Is Nothing Then Return Nothing
 
-                Return New Models.OrderStatus(mSysArgs).FetchListForComboControl()
+                Return New OrderStatus(mSysArgs).FetchListForComboControl()
             End Get
         End Property
 
@@ -343,7 +343,7 @@ Partial Public Class ReportDataFactory
             Get
                 If mSysArgs Is Nothing Then Return Nothing
 
-                Return New Models.CustomerGroup(mSysArgs).FetchListForComboControl()
+                Return New CustomerGroup(mSysArgs).FetchListForComboControl()
             End Get
         End Property
 

@@ -115,7 +115,7 @@ Partial Public Class ReportDataFactory
                 ' instead of a table. Code binding this property must allow for that.
                 If mSysArgs Is Nothing Then Return Nothing
 
-                Return New OrganicField.BusinessObjects.Planting(mSysArgs).FetchListForComboControl
+                Return New Planting(mSysArgs).FetchListForComboControl
             End Get
         End Property
 

@@ -51,7 +51,7 @@ Partial Public Class ReportDataFactory
             lastDespatchTable = "dbo.vw_PalletReport_DespatchPallet"
         End If
 
-        If ReportDataFactory.Registry.AppReg(sysArgs, transaction).UseAllocatedPalletStatus = True Then
+        If Registry.AppReg(sysArgs, transaction).UseAllocatedPalletStatus = True Then
             allocatedSelectText = ",vw_PalletReport_DespatchPallet.DespatchRef as AllocatedDespatchRef"
             allocatedJoinText = " LEFT OUTER JOIN dbo.vw_LatestPalletDespatchAllocation On dbo.vw_PalletReport.PalletId = dbo.vw_LatestPalletDespatchAllocation.PalletId "
         End If
@@ -78,13 +78,13 @@ Partial Public Class ReportDataFactory
         RemoveFilters(ex, args)
 
         Dim selectTempText As String = ""
-        If ReportDataFactory.Registry.AppReg(sysArgs).EnableTemperatures Then
+        If Registry.AppReg(sysArgs).EnableTemperatures Then
             selectTempText = ", dbo.vw_PalletReport.InwardsReceiptNumber, dbo.vw_PalletReport.TipDate"
         End If
         Dim selectFieldPackText As String = ""
         ' And evaluates both sides, so FieldPackQualityIds must not be Nothing even when field
         ' pack quality is disabled.
-        If ReportDataFactory.Registry.AppReg(sysArgs).EnableFieldPackQuality And args.FieldPackQualityIds.Count > 0 Then
+        If Registry.AppReg(sysArgs).EnableFieldPackQuality And args.FieldPackQualityIds.Count > 0 Then
             selectFieldPackText = ", dbo.vw_PalletReport.FieldPackQualityId, dbo.vw_PalletReport.FieldPackQualityCode, dbo.vw_PalletReport.FieldPackQualityDescription, dbo.vw_PalletReport.FieldPackQualityExportCode"
         End If
         ' Keep the text " FROM dbo.vw_PalletReport" unchanged, because the market-column step

@@ -382,6 +382,14 @@ Partial Public Class ReportDataFactory
     where = where & criteria
   End Sub
 
+  ''' <summary>
+  ''' Values of OrderSummaryReportCriteriaArguments.ReportByCriteria (0 means not set).
+  ''' </summary>
+  Public Enum OrderSummaryReportCriteria
+    OrderedProduct = 1
+    ReplacementProduct = 2 ' value not given by any caller
+  End Enum
+
   Public Shared Function GetOrderSummaryReportDataSource(ByVal sysArgs As ISystemArguments, ByVal transaction As DbTransaction, ByVal args As OrderSummaryReportCriteriaArguments) As DataTable
     Dim tempTable As DataTable
 

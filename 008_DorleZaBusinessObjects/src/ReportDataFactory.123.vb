@@ -311,7 +311,7 @@ Partial Public Class ReportDataFactory
                 ' The lookup gets arguments built from mSysArgs alone, not from this object. Each
                 ' read constructs a new business object and fetches again, and nothing is cached
                 ' here.
-                Dim args As New FilterArguments(mSysArgs)
+                Dim args As ISystemArguments = mSysArgs
                 Dim businessObject As New Order(args)
                 Return businessObject.FetchListForComboControl
             End Get
@@ -376,7 +376,7 @@ Partial Public Class ReportDataFactory
         Public ReadOnly Property Batch_DataSource() As DataTable
             Get
                 If mSysArgs Is Nothing Then Return Nothing
-                Dim args As New FilterArguments(mSysArgs)
+                Dim args As ISystemArguments = mSysArgs
                 Dim businessObject As New Batch(args)
                 Return businessObject.FetchListForComboControl
             End Get
@@ -452,7 +452,7 @@ Partial Public Class ReportDataFactory
         Public ReadOnly Property Planting_DataSource() As DataTable
             Get
                 If mSysArgs Is Nothing Then Return Nothing
-                Dim args As New FilterArguments(mSysArgs)
+                Dim args As ISystemArguments = mSysArgs
                 Dim businessObject As New Planting(args)
                 Return businessObject.FetchListForComboControl
             End Get
@@ -528,7 +528,7 @@ Partial Public Class ReportDataFactory
         Public ReadOnly Property Supplier_DataSource() As DataTable
             Get
                 If mSysArgs Is Nothing Then Return Nothing
-                Dim args As New FilterArguments(mSysArgs)
+                Dim args As ISystemArguments = mSysArgs
                 Dim businessObject As New Supplier(args)
                 Return businessObject.FetchListForComboControl
             End Get

@@ -54,7 +54,7 @@ Partial Public Class ReportDataFactory
 				' Nothing instead of a list. Each read fetches the list again; nothing is cached
 				' here.
 				If mSysArgs Is Nothing Then Return Nothing
-				Return HandlingUnitType.FetchListForComboControl(mSysArgs)
+				Return (New HandlingUnitType(mSysArgs)).FetchListForComboControl()
 			End Get
 		End Property
 
@@ -165,7 +165,7 @@ Partial Public Class ReportDataFactory
 				If mSysArgs Is Nothing Then Return Nothing
 				' Same guard as the handling unit type list: no system arguments gives Nothing,
 				' and every read fetches again.
-				Return Product.FetchListForComboControl(mSysArgs)
+				Return (New Product(mSysArgs)).FetchListForComboControl()
 			End Get
 		End Property
 
@@ -245,7 +245,7 @@ Partial Public Class ReportDataFactory
 			Get
 				If mSysArgs Is Nothing Then Return Nothing
 				' Same guard: no system arguments gives Nothing, and every read fetches again.
-				Return Customer.FetchListForComboControl(mSysArgs)
+				Return (New Customer(mSysArgs)).FetchListForComboControl()
 			End Get
 		End Property
 
@@ -353,7 +353,7 @@ Partial Public Class ReportDataFactory
 			Get
 				If mSysArgs Is Nothing Then Return Nothing
 				' Same guard: no system arguments gives Nothing, and every read fetches again.
-				Return CustomerGroup.FetchListForComboControl(mSysArgs)
+				Return (New CustomerGroup(mSysArgs)).FetchListForComboControl()
 			End Get
 		End Property
 
@@ -442,7 +442,7 @@ Partial Public Class ReportDataFactory
 			Get
 				If mSysArgs Is Nothing Then Return Nothing
 				' Same guard: no system arguments gives Nothing, and every read fetches again.
-				Return ProductSize.FetchListForComboControl(mSysArgs)
+				Return (New ProductSize(mSysArgs)).FetchListForComboControl()
 			End Get
 		End Property
 

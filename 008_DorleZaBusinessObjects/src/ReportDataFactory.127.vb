@@ -453,9 +453,9 @@ Partial Public Class ReportDataFactory
                 If mSysArgs Is Nothing Then
                     Return Nothing
                 End If
-                ' Each read constructs a new view object and fetches again. Nothing is cached
+                ' Each read constructs a new Despatch and fetches again. Nothing is cached
                 ' here.
-                Dim newView As New vw_despatch_selection_Dapper(mSysArgs)
+                Dim newView As New Despatch(mSysArgs)
                 Return newView.FetchListForComboControl()
             End Get
         End Property
@@ -596,9 +596,9 @@ Partial Public Class ReportDataFactory
                 If mSysArgs Is Nothing Then
                     Return Nothing
                 End If
-                ' Each read constructs a new view object and fetches again. Nothing is cached
+                ' Each read constructs a new Facility and fetches again. Nothing is cached
                 ' here.
-                Dim newView As New vw_facility_selection_Dapper(mSysArgs)
+                Dim newView As New Facility(mSysArgs)
                 Return newView.FetchListForComboControl()
             End Get
         End Property

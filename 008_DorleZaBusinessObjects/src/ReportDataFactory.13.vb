@@ -87,7 +87,7 @@ Partial Public Class ReportDataFactory
         Dim groupBy As String
         Dim where As String
         Dim c As Currency = New Currency(sysArgs)
-        Dim appReg As AppRegistryWraper = Registry.AppReg(sysArgs)
+        Dim appReg As DorleZa.RegistryWrappers.AppRegistryWraper = Registry.AppReg(sysArgs)
 
         useForex = appReg.UseForex
         enableTrader = appReg.EnableTrader

@@ -234,12 +234,12 @@ Partial Public Class ReportDataFactory
         End Property
 
         ''' <summary>
-        ''' With no filter set, the getter returns YesNoAnyState.NotSet. This filter goes through
+        ''' With no filter set, the getter returns YesNoAnyState.Any. This filter goes through
         ''' SetYesNoAnyStateFilter, which takes no DbType.
         ''' </summary>
         Public Property AllowMixedMaterial(Optional arithOperator As String = "=") As YesNoAnyState
             Get
-                Return Me.GetFilterValue(Of YesNoAnyState)(ViewTableName, "AllowMixedMaterial", YesNoAnyState.NotSet)
+                Return Me.GetFilterValue(Of YesNoAnyState)(ViewTableName, "AllowMixedMaterial", YesNoAnyState.Any)
             End Get
             Set(value As YesNoAnyState)
                 ' The description shows the enum's integer value, not its name, so the readable
@@ -250,7 +250,7 @@ Partial Public Class ReportDataFactory
 
         Public Property MixedMaterial(Optional arithOperator As String = "=") As YesNoAnyState
             Get
-                Return Me.GetFilterValue(Of YesNoAnyState)(ViewTableName, "MixedMaterial", YesNoAnyState.NotSet)
+                Return Me.GetFilterValue(Of YesNoAnyState)(ViewTableName, "MixedMaterial", YesNoAnyState.Any)
             End Get
             Set(value As YesNoAnyState)
                 Me.SetYesNoAnyStateFilter(ViewTableName, "MixedMaterial", value, arithOperator, "Mixed Material" & arithOperator & " " & System.Convert.ToString(CType(value, System.Int32)))
@@ -415,12 +415,12 @@ Partial Public Class ReportDataFactory
         End Property
 
         ''' <summary>
-        ''' This follows the same rules as MixedMaterial: NotSet when unset, and numeric enum text
+        ''' This follows the same rules as MixedMaterial: Any when unset, and numeric enum text
         ''' in the description.
         ''' </summary>
         Public Property IsBinPalletType(Optional arithOperator As String = "=") As YesNoAnyState
             Get
-                Return Me.GetFilterValue(Of YesNoAnyState)(ViewTableName, "IsBinPalletType", YesNoAnyState.NotSet)
+                Return Me.GetFilterValue(Of YesNoAnyState)(ViewTableName, "IsBinPalletType", YesNoAnyState.Any)
             End Get
             Set(value As YesNoAnyState)
                 Me.SetYesNoAnyStateFilter(ViewTableName, "IsBinPalletType", value, arithOperator, "Is Bin Pallet Type" & arithOperator & " " & System.Convert.ToString(CType(value, System.Int32)))

@@ -48,7 +48,7 @@ Partial Public Class ReportDataFactory
             Set(value As List(Of Object))
                 ' Only the view, field, type and values are passed here. Use SetPackGradeIds when
                 ' the report header needs readable text for this filter.
-                SetFilter(ViewTableName, "PackGradeId", DbType.Int32, value)
+                SetFilter(ViewTableName, "PackGradeId", DbType.Int32, value, "=")
             End Set
         End Property
 
@@ -74,9 +74,9 @@ Partial Public Class ReportDataFactory
                 description = String.Empty
             End If
 
-            ' The operator argument is left out because a list filter carries no comparison. The
+            ' A list filter takes "=", which gives IN for a list. The
             ' last argument repeats the field name as it is used elsewhere in this class.
-            SetFilter(ViewTableName, "PackGradeId", DbType.Int32, values, , description, "PackGradeId")
+            SetFilter(ViewTableName, "PackGradeId", DbType.Int32, values, "=", description, "PackGradeId")
         End Sub
         ''' <summary>
         ''' The header text is built from the caller's description, not from the value. A value of
@@ -175,7 +175,7 @@ Partial Public Class ReportDataFactory
                 Return values
             End Get
             Set(value As List(Of Object))
-                SetFilter(ViewTableName, "PackProduceId", DbType.Int32, value)
+                SetFilter(ViewTableName, "PackProduceId", DbType.Int32, value, "=")
             End Set
         End Property
 
@@ -197,7 +197,7 @@ Partial Public Class ReportDataFactory
                 description = String.Empty
             End If
 
-            SetFilter(ViewTableName, "PackProduceId", DbType.Int32, values, , description, "PackProduceId")
+            SetFilter(ViewTableName, "PackProduceId", DbType.Int32, values, "=", description, "PackProduceId")
         End Sub
 
         ''' <summary>
@@ -277,7 +277,7 @@ Partial Public Class ReportDataFactory
                 Return values
             End Get
             Set(value As List(Of Object))
-                SetFilter(ViewTableName, "PackHandlingUnitId", DbType.Int32, value)
+                SetFilter(ViewTableName, "PackHandlingUnitId", DbType.Int32, value, "=")
             End Set
         End Property
 
@@ -306,7 +306,7 @@ Partial Public Class ReportDataFactory
                 Return values
             End Get
             Set(value As List(Of Object))
-                SetFilter(ViewTableName, "PackHandlingUnitTypeId", DbType.Int32, value)
+                SetFilter(ViewTableName, "PackHandlingUnitTypeId", DbType.Int32, value, "=")
             End Set
         End Property
 
@@ -327,7 +327,7 @@ Partial Public Class ReportDataFactory
                 description = String.Empty
             End If
 
-            SetFilter(ViewTableName, "PackHandlingUnitId", DbType.Int32, values, , description, "PackHandlingUnitId")
+            SetFilter(ViewTableName, "PackHandlingUnitId", DbType.Int32, values, "=", description, "PackHandlingUnitId")
         End Sub
 
         ''' <summary>
@@ -348,7 +348,7 @@ Partial Public Class ReportDataFactory
                 description = String.Empty
             End If
 
-            SetFilter(ViewTableName, "PackHandlingUnitTypeId", DbType.Int32, values, , description, "PackHandlingUnitTypeId")
+            SetFilter(ViewTableName, "PackHandlingUnitTypeId", DbType.Int32, values, "=", description, "PackHandlingUnitTypeId")
         End Sub
 
         ''' <summary>
@@ -427,7 +427,7 @@ Partial Public Class ReportDataFactory
                 Return values
             End Get
             Set(value As List(Of Object))
-                SetFilter(ViewTableName, "PackProductSizeId", DbType.Int32, value)
+                SetFilter(ViewTableName, "PackProductSizeId", DbType.Int32, value, "=")
             End Set
         End Property
 
@@ -449,7 +449,7 @@ Partial Public Class ReportDataFactory
                 description = String.Empty
             End If
 
-            SetFilter(ViewTableName, "PackProductSizeId", DbType.Int32, values, , description, "PackProductSizeId")
+            SetFilter(ViewTableName, "PackProductSizeId", DbType.Int32, values, "=", description, "PackProductSizeId")
         End Sub
 
         Public Sub SetPackProductSizeCode(value As String, description As String, Optional arithOperator As String = "=")
@@ -525,7 +525,7 @@ Partial Public Class ReportDataFactory
                 Return values
             End Get
             Set(value As List(Of Object))
-                SetFilter(ViewTableName, "PackProductColourId", DbType.Int32, value)
+                SetFilter(ViewTableName, "PackProductColourId", DbType.Int32, value, "=")
             End Set
         End Property
 
@@ -547,7 +547,7 @@ Partial Public Class ReportDataFactory
                 description = String.Empty
             End If
 
-            SetFilter(ViewTableName, "PackProductColourId", DbType.Int32, values, , description, "PackProductColourId")
+            SetFilter(ViewTableName, "PackProductColourId", DbType.Int32, values, "=", description, "PackProductColourId")
         End Sub
         Public Sub SetPackProductColourCode(value As String, description As String, Optional arithOperator As String = "=")
             SetFilter(ViewTableName, "PackProductColourCode", DbType.AnsiString, value, arithOperator, "Pack Product Colour Code" & arithOperator & " " & description, "PackProductColourCode")
@@ -621,7 +621,7 @@ Partial Public Class ReportDataFactory
                 Return values
             End Get
             Set(value As List(Of Object))
-                SetFilter(ViewTableName, "PackBrandId", DbType.Int32, value)
+                SetFilter(ViewTableName, "PackBrandId", DbType.Int32, value, "=")
             End Set
         End Property
 
@@ -643,7 +643,7 @@ Partial Public Class ReportDataFactory
                 description = String.Empty
             End If
 
-            SetFilter(ViewTableName, "PackBrandId", DbType.Int32, values, , description, "PackBrandId")
+            SetFilter(ViewTableName, "PackBrandId", DbType.Int32, values, "=", description, "PackBrandId")
         End Sub
 
         Public Sub SetPackBrandCode(value As String, description As String, Optional arithOperator As String = "=")

@@ -237,12 +237,12 @@ Partial Public Class ReportDataFactory
             End Set
         End Property
         ''' <summary>
-        ''' A YesNoAnyState filter that reads back as NA when unset. Its description shows the
+        ''' A YesNoAnyState filter that reads back as Any when unset. Its description shows the
         ''' state's numeric value, because of CInt, rather than its name.
         ''' </summary>
         Public Property IsSnapshot(Optional arithOperator As String = "=") As YesNoAnyState
             Get
-                Return GetFilterValue(Of YesNoAnyState)(ViewTableName, FieldNames.IsSnapshot, YesNoAnyState.NA)
+                Return GetFilterValue(Of YesNoAnyState)(ViewTableName, FieldNames.IsSnapshot, YesNoAnyState.Any)
             End Get
             Set(Value As YesNoAnyState)
                 SetYesNoAnyStateFilter(ViewTableName, FieldNames.IsSnapshot, Value, arithOperator, "Is Snapshot" & arithOperator & " " & Convert.ToString(CInt(Value)))
@@ -469,12 +469,12 @@ Partial Public Class ReportDataFactory
             End Set
         End Property
         ''' <summary>
-        ''' This is the same YesNoAnyState pattern as IsSnapshot. NA is returned when no filter
+        ''' This is the same YesNoAnyState pattern as IsSnapshot. Any is returned when no filter
         ''' exists, and the description shows the state's numeric value.
         ''' </summary>
         Public Property PackagingChargesApplicable(Optional arithOperator As String = "=") As YesNoAnyState
             Get
-                Return GetFilterValue(Of YesNoAnyState)(ViewTableName, "PackagingChargesApplicable", YesNoAnyState.NA)
+                Return GetFilterValue(Of YesNoAnyState)(ViewTableName, "PackagingChargesApplicable", YesNoAnyState.Any)
             End Get
             Set(Value As YesNoAnyState)
                 SetYesNoAnyStateFilter(ViewTableName, "PackagingChargesApplicable", Value, arithOperator, "Packaging Charges Applicable" & arithOperator & " " & Convert.ToString(CInt(Value)))

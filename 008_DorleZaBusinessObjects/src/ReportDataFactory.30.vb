@@ -33,7 +33,7 @@ Partial Public Class ReportDataFactory
                 ' If the default is returned, Nothing converts to Date.MinValue for the Date
                 ' result. The From and To getters default to Constants.EmptyDateValue instead, so
                 ' test each against its own empty value.
-                Return GetFilterValue(ViewTableName, "OrderLineDeletedDate", Nothing)
+                Return GetFilterValue(Of Date)(ViewTableName, "OrderLineDeletedDate", Nothing)
             End Get
             Set(value As Date)
                 ' Convert.ToString prints the full date and time in the current culture, while the
@@ -139,11 +139,11 @@ Partial Public Class ReportDataFactory
                     Return Nothing
                 Else
                     Dim c As Customer
-                    Dim l As IList(Of Customer)
+                    Dim l As DataTable
 
                     c = New Customer(mSysArgs)
                     l = c.FetchListForComboControl(Nothing)
-                    Return l.ToDataTable
+                    Return l
                 End If
             End Get
         End Property
@@ -248,11 +248,11 @@ Partial Public Class ReportDataFactory
                     Return Nothing
                 Else
                     Dim c As Product
-                    Dim l As IList(Of Product)
+                    Dim l As DataTable
 
                     c = New Product(mSysArgs)
                     l = c.FetchListForComboControl(Nothing)
-                    Return l.ToDataTable
+                    Return l
                 End If
             End Get
         End Property
@@ -342,11 +342,11 @@ Partial Public Class ReportDataFactory
                     Return Nothing
                 Else
                     Dim c As OrderType
-                    Dim l As IList(Of OrderType)
+                    Dim l As DataTable
 
                     c = New OrderType(mSysArgs)
                     l = c.FetchListForComboControl(Nothing)
-                    Return l.ToDataTable
+                    Return l
                 End If
             End Get
         End Property
@@ -435,11 +435,11 @@ Partial Public Class ReportDataFactory
                     Return Nothing
                 Else
                     Dim c As OrderStatus
-                    Dim l As IList(Of OrderStatus)
+                    Dim l As DataTable
 
                     c = New OrderStatus(mSysArgs)
                     l = c.FetchListForComboControl(Nothing)
-                    Return l.ToDataTable
+                    Return l
                 End If
             End Get
         End Property
@@ -529,11 +529,11 @@ Partial Public Class ReportDataFactory
                     Return Nothing
                 Else
                     Dim c As CustomerGroup
-                    Dim l As IList(Of CustomerGroup)
+                    Dim l As DataTable
 
                     c = New CustomerGroup(mSysArgs)
                     l = c.FetchListForComboControl(Nothing)
-                    Return l.ToDataTable
+                    Return l
                 End If
             End Get
         End Property
@@ -738,11 +738,11 @@ Partial Public Class ReportDataFactory
                     Return Nothing
                 Else
                     Dim c As Customer
-                    Dim l As IList(Of Customer)
+                    Dim l As DataTable
 
                     c = New Customer(mSysArgs)
                     l = c.FetchListForComboControl(Nothing)
-                    Return l.ToDataTable
+                    Return l
                 End If
             End Get
         End Property
@@ -840,7 +840,7 @@ Partial Public Class ReportDataFactory
             Get
                 ' If the default is returned, Nothing converts to Date.MinValue, not
                 ' Constants.EmptyDateValue as FromOrderDate and ToOrderDate use.
-                Return GetFilterValue(ViewTableName, "OrderDate", Nothing)
+                Return GetFilterValue(Of Date)(ViewTableName, "OrderDate", Nothing)
             End Get
             Set(value As Date)
                 ' Prints the full date and time in the current culture, unlike the short date used
@@ -963,7 +963,7 @@ Partial Public Class ReportDataFactory
             Get
                 ' If the default is returned, Nothing converts to Date.MinValue for the Date
                 ' result.
-                Return GetFilterValue(ViewTableName, "DespatchDate", Nothing)
+                Return GetFilterValue(Of Date)(ViewTableName, "DespatchDate", Nothing)
             End Get
             Set(value As Date)
                 SetFilter(ViewTableName, "DespatchDate", DbType.DateTime, value, arithOperator, "Despatch Date " & arithOperator & " " & Convert.ToString(value))

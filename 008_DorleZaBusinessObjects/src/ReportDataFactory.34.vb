@@ -710,9 +710,9 @@ Partial Public Class ReportDataFactory
 
         Public Overloads Property InwardsProduct(Optional ByVal arithOperator As String = "=") As Torvovia.Core.Data.YesNoAnyState
             Get
-                ' Reads back DontCare when no filter is stored. The arithOperator argument is
+                ' Reads back Any when no filter is stored. The arithOperator argument is
                 ' ignored here, as in the other getters.
-                Return GetFilterValue(Of Torvovia.Core.Data.YesNoAnyState)(ViewTableName, "InwardsProduct", YesNoAnyState.DontCare)
+                Return GetFilterValue(Of Torvovia.Core.Data.YesNoAnyState)(ViewTableName, "InwardsProduct", YesNoAnyState.Any)
             End Get
             Set(value As Torvovia.Core.Data.YesNoAnyState)
                 ' Tri-state flags go through SetYesNoAnyStateFilter rather than SetFilter, so no
@@ -899,9 +899,9 @@ Partial Public Class ReportDataFactory
         ''' <remarks></remarks>
         Public Overloads Property ShowInStockTake(Optional ByVal arithOperator As String = "=") As Torvovia.Core.Data.YesNoAnyState
             Get
-                ' Same tri-state handling as InwardsProduct. DontCare is returned when nothing is
+                ' Same tri-state handling as InwardsProduct. Any is returned when nothing is
                 ' stored.
-                Return GetFilterValue(Of Torvovia.Core.Data.YesNoAnyState)(ViewTableName, "ShowInStockTake", YesNoAnyState.DontCare)
+                Return GetFilterValue(Of Torvovia.Core.Data.YesNoAnyState)(ViewTableName, "ShowInStockTake", YesNoAnyState.Any)
             End Get
             Set(value As Torvovia.Core.Data.YesNoAnyState)
                 ' The description records the integer of the state, so the report text shows a

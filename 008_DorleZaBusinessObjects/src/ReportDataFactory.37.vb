@@ -68,7 +68,7 @@ Partial Public Class ReportDataFactory
             Set(value As List(Of Object))
                 ' This stores the identifiers with no description and no parameter name.
                 ' SetSupplierModuleIds supplies both, with "=" as the operator.
-                SetFilter(ViewTableName, FieldNames.SupplierModuleId, DbType.Int32, value)
+                SetFilter(ViewTableName, FieldNames.SupplierModuleId, DbType.Int32, value, "=")
             End Set
         End Property
 
@@ -143,7 +143,7 @@ Partial Public Class ReportDataFactory
         ''' passed on keep it.
         ''' </summary>
         Public Sub SetInvoiceDateDateRange(fromDate As Date, toDate As Date)
-            SetDateRange(ViewTableName, PaymentSummaryReportCriteriaArguments.FieldNames.InvoiceDate, fromDate, toDate, description:="Invoice Date >= " & fromDate.ToShortDateString(), description2:="Invoice Date <= " & toDate.ToShortDateString())
+            SetDateRange(ViewTableName, PaymentSummaryReportCriteriaArguments.FieldNames.InvoiceDate, fromDate, toDate, fromDescription:="Invoice Date >= " & fromDate.ToShortDateString(), toDescription:="Invoice Date <= " & toDate.ToShortDateString())
         End Sub
         ''' <summary>
         ''' The lower bound reads and writes under the parameter name from GetFromParameterName,
@@ -255,7 +255,7 @@ Partial Public Class ReportDataFactory
         ''' ToShortDateString.
         ''' </summary>
         Public Sub SetDeletedDateDateRange(fromDate As Date, toDate As Date)
-            SetDateRange(ViewTableName, PaymentSummaryReportCriteriaArguments.FieldNames.DeletedDate, fromDate, toDate, description:="[ Deleted  Date] >= " & fromDate.ToShortDateString(), description2:="[ Deleted  Date] <= " & toDate.ToShortDateString())
+            SetDateRange(ViewTableName, PaymentSummaryReportCriteriaArguments.FieldNames.DeletedDate, fromDate, toDate, fromDescription:="[ Deleted  Date] >= " & fromDate.ToShortDateString(), toDescription:="[ Deleted  Date] <= " & toDate.ToShortDateString())
         End Sub
         ''' <summary>
         ''' This is the lower bound of Deleted Date, kept apart from ToDeletedDate by the
@@ -389,7 +389,7 @@ Partial Public Class ReportDataFactory
         ''' ToShortDateString.
         ''' </summary>
         Public Sub SetStartDateDateRange(fromDate As Date, toDate As Date)
-            SetDateRange(ViewTableName, PaymentSummaryReportCriteriaArguments.FieldNames.StartDate, fromDate, toDate, description:="Start Date >= " & fromDate.ToShortDateString(), description2:="Start Date <= " & toDate.ToShortDateString())
+            SetDateRange(ViewTableName, PaymentSummaryReportCriteriaArguments.FieldNames.StartDate, fromDate, toDate, fromDescription:="Start Date >= " & fromDate.ToShortDateString(), toDescription:="Start Date <= " & toDate.ToShortDateString())
         End Sub
         ''' <summary>
         ''' This is the lower bound of Start Date, under the parameter name from
@@ -453,7 +453,7 @@ Partial Public Class ReportDataFactory
         ''' ToShortDateString.
         ''' </summary>
         Public Sub SetEndDateDateRange(fromDate As Date, toDate As Date)
-            SetDateRange(ViewTableName, PaymentSummaryReportCriteriaArguments.FieldNames.EndDate, fromDate, toDate, description:="End Date >= " & fromDate.ToShortDateString(), description2:="End Date <= " & toDate.ToShortDateString())
+            SetDateRange(ViewTableName, PaymentSummaryReportCriteriaArguments.FieldNames.EndDate, fromDate, toDate, fromDescription:="End Date >= " & fromDate.ToShortDateString(), toDescription:="End Date <= " & toDate.ToShortDateString())
         End Sub
         ''' <summary>
         ''' This is the lower bound of End Date, under the parameter name from
@@ -567,7 +567,7 @@ Partial Public Class ReportDataFactory
             Set(value As List(Of Object))
                 ' This stores the identifiers with no description and no parameter name;
                 ' SetPaymentRunIds supplies both.
-                SetFilter(ViewTableName, "PaymentRunID", DbType.Int32, value)
+                SetFilter(ViewTableName, "PaymentRunID", DbType.Int32, value, "=")
             End Set
         End Property
         ''' <summary>
@@ -642,7 +642,7 @@ Partial Public Class ReportDataFactory
                 Return result
             End Get
             Set(value As List(Of Object))
-                SetFilter(ViewTableName, "ProductId", DbType.Int32, value)
+                SetFilter(ViewTableName, "ProductId", DbType.Int32, value, "=")
             End Set
         End Property
         ''' <summary>
@@ -716,7 +716,7 @@ Partial Public Class ReportDataFactory
                 Return result
             End Get
             Set(value As List(Of Object))
-                SetFilter(ViewTableName, "ProductGroupID", DbType.Int32, value)
+                SetFilter(ViewTableName, "ProductGroupID", DbType.Int32, value, "=")
             End Set
         End Property
         ''' <summary>

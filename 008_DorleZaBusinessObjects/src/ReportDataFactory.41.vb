@@ -152,7 +152,7 @@ Partial Public Class ReportDataFactory
             ' The operator is fixed at >=, so the bound is inclusive. The description shows only
             ' the short date in the current culture, but the full value, time included, is what
             ' gets stored.
-            Me.SetFilter(Me.ViewTableName, FieldNames.StartDate, DbType.DateTime, value, GreaterThanOrEqualToArithmaticOperatorSymbol, _
+            Me.SetFilter(Me.ViewTableName, FieldNames.StartDate, DbType.DateTime, value, ">=", _
                          "Start Date >= " & value.ToShortDateString, _
                          GetFromParameterName(FieldNames.StartDate))
          End Set
@@ -165,7 +165,7 @@ Partial Public Class ReportDataFactory
          Set(ByVal value As Date)
             ' The operator is fixed at <=. A value carrying midnight includes only the first
             ' instant of that day, even though the description shows the whole date.
-            Me.SetFilter(Me.ViewTableName, FieldNames.StartDate, DbType.DateTime, value, LessThanOrEqualToArithmaticOperatorSymbol, _
+            Me.SetFilter(Me.ViewTableName, FieldNames.StartDate, DbType.DateTime, value, "<=", _
                          "Start Date <= " & value.ToShortDateString, _
                          GetToParameterName(FieldNames.StartDate))
          End Set
@@ -222,7 +222,7 @@ Partial Public Class ReportDataFactory
             Return Me.GetFilterValue(Of Date)(Me.ViewTableName, FieldNames.EndDate, GetFromParameterName(FieldNames.EndDate), Torvovia.Interfaces.Constants.EmptyDateValue)
          End Get
          Set(ByVal value As Date)
-            Me.SetFilter(Me.ViewTableName, FieldNames.EndDate, DbType.DateTime, value, GreaterThanOrEqualToArithmaticOperatorSymbol, _
+            Me.SetFilter(Me.ViewTableName, FieldNames.EndDate, DbType.DateTime, value, ">=", _
                          "End Date >= " & value.ToShortDateString, _
                          GetFromParameterName(FieldNames.EndDate))
          End Set
@@ -237,7 +237,7 @@ Partial Public Class ReportDataFactory
          Set(ByVal value As Date)
             ' The operator is fixed at <=, an inclusive bound. The description shows only the
             ' short date, but the full value is stored.
-            Me.SetFilter(Me.ViewTableName, FieldNames.EndDate, DbType.DateTime, value, LessThanOrEqualToArithmaticOperatorSymbol, _
+            Me.SetFilter(Me.ViewTableName, FieldNames.EndDate, DbType.DateTime, value, "<=", _
                          "End Date <= " & value.ToShortDateString, _
                          GetToParameterName(FieldNames.EndDate))
          End Set
@@ -493,7 +493,7 @@ Partial Public Class ReportDataFactory
          Set(ByVal value As Date)
             ' The operator is fixed at >=, an inclusive bound. The description shows only the
             ' short date, but the full value is stored.
-            Me.SetFilter(Me.ViewTableName, FieldNames.StartDate, DbType.DateTime, value, GreaterThanOrEqualToArithmaticOperatorSymbol, _
+            Me.SetFilter(Me.ViewTableName, FieldNames.StartDate, DbType.DateTime, value, ">=", _
                          "Start Date >= " & value.ToShortDateString, _
                          GetFromParameterName(FieldNames.StartDate))
          End Set
@@ -504,7 +504,7 @@ Partial Public Class ReportDataFactory
             Return Me.GetFilterValue(Of Date)(Me.ViewTableName, FieldNames.StartDate, GetToParameterName(FieldNames.StartDate), Torvovia.Interfaces.Constants.EmptyDateValue)
          End Get
          Set(ByVal value As Date)
-            Me.SetFilter(Me.ViewTableName, FieldNames.StartDate, DbType.DateTime, value, LessThanOrEqualToArithmaticOperatorSymbol, _
+            Me.SetFilter(Me.ViewTableName, FieldNames.StartDate, DbType.DateTime, value, "<=", _
                          "Start Date <= " & value.ToShortDateString, _
                          GetToParameterName(FieldNames.StartDate))
          End Set

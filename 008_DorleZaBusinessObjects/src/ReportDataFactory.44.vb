@@ -591,8 +591,8 @@ Partial Public Class ReportDataFactory
         ''' <param name="arithOperator">An optional DB operator clause</param>
         Public Property ExternalSupplier(Optional ByVal arithOperator As String = "=") As YesNoAnyState
             Get
-                ' YesNoAnyState.All is returned when no filter is set.
-                Return GetFilterValue(Of YesNoAnyState)(ViewTableName, "ExternalSupplier", YesNoAnyState.All)
+                ' YesNoAnyState.Any is returned when no filter is set.
+                Return GetFilterValue(Of YesNoAnyState)(ViewTableName, "ExternalSupplier", YesNoAnyState.Any)
             End Get
             Set(ByVal value As YesNoAnyState)
                 ' CInt puts the enum's integer value into the text, not its member name. This

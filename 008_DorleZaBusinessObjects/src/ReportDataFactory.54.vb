@@ -27,9 +27,9 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property Exported(Optional ByVal arithOperator As String = "=") As Torvovia.Core.Data.YesNoAnyState
             Get
-                ' YesNoAnyState.All is the fallback for Exported, Emailed and
+                ' YesNoAnyState.Any is the fallback for Exported, Emailed and
                 ' CountUnitsAtPalletLevel.
-                Return GetFilterValue(Of Torvovia.Core.Data.YesNoAnyState)(ViewTableName, "Exported", Torvovia.Core.Data.YesNoAnyState.All)
+                Return GetFilterValue(Of Torvovia.Core.Data.YesNoAnyState)(ViewTableName, "Exported", Torvovia.Core.Data.YesNoAnyState.Any)
             End Get
             Set(ByVal value As Torvovia.Core.Data.YesNoAnyState)
                 ' The description uses the enum's numeric value, not its name, because of the
@@ -40,7 +40,7 @@ Partial Public Class ReportDataFactory
         End Property
         Public Property Emailed(Optional ByVal arithOperator As String = "=") As Torvovia.Core.Data.YesNoAnyState
             Get
-                Return GetFilterValue(Of Torvovia.Core.Data.YesNoAnyState)(ViewTableName, "Emailed", Torvovia.Core.Data.YesNoAnyState.All)
+                Return GetFilterValue(Of Torvovia.Core.Data.YesNoAnyState)(ViewTableName, "Emailed", Torvovia.Core.Data.YesNoAnyState.Any)
             End Get
             Set(ByVal value As Torvovia.Core.Data.YesNoAnyState)
                 ' As with Exported, the getter ignores arithOperator and the description shows
@@ -462,7 +462,7 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property CountUnitsAtPalletLevel(Optional ByVal arithOperator As String = "=") As Torvovia.Core.Data.YesNoAnyState
             Get
-                Return GetFilterValue(Of Torvovia.Core.Data.YesNoAnyState)(ViewTableName, "CountUnitsAtPalletLevel", Torvovia.Core.Data.YesNoAnyState.All)
+                Return GetFilterValue(Of Torvovia.Core.Data.YesNoAnyState)(ViewTableName, "CountUnitsAtPalletLevel", Torvovia.Core.Data.YesNoAnyState.Any)
             End Get
             Set(ByVal value As Torvovia.Core.Data.YesNoAnyState)
                 SetYesNoAnyStateFilter(ViewTableName, "CountUnitsAtPalletLevel", value, arithOperator,

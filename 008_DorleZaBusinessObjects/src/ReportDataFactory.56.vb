@@ -58,7 +58,7 @@ Partial Public Class ReportDataFactory
         Public Property TipDate(Optional arithOperator As String = "=") As Date
             Get
                 Return GetFilterValue(Of Date)(tableName:="Packrun_1",
-                                            FieldName:="StartDateTime")
+                                            parameterName:="StartDateTime", ifNull:=Nothing)
             End Get
             Set(value As Date)
                 ' Convert.ToString keeps the time of day, so this description can show a time. The
@@ -99,8 +99,8 @@ Partial Public Class ReportDataFactory
                 SetDynamicFilter(tableName:="Packrun_1",
                                 FieldName:="StartDateTime",
                                 dataType:=DbType.DateTime,
-                                DynamicParameterTypeID:=value,
-                                parameterName:="TipDate")
+                                parameterTypeID:=value,
+                                description:="TipDate")
             End Set
         End Property
 
@@ -188,7 +188,7 @@ Partial Public Class ReportDataFactory
         Public Property PackQuantity(Optional arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(tableName:="Pallet",
-                                            FieldName:="Quantity")
+                                            parameterName:="Quantity", ifNull:=Nothing)
             End Get
             Set(value As Integer)
                 SetFilter(tableName:="Pallet",
@@ -222,7 +222,7 @@ Partial Public Class ReportDataFactory
         Public Property PackProductId(Optional arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(tableName:="Pallet",
-                                            FieldName:="PackProductId")
+                                            parameterName:="PackProductId", ifNull:=Nothing)
             End Get
             Set(value As Integer)
                 SetFilter(tableName:="Pallet",
@@ -247,7 +247,7 @@ Partial Public Class ReportDataFactory
                 Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(SysArgs:=mSysArgs,
                                                                      TableName:="Pallet",
                                                                      FieldName:="PackProductId",
-                                                                     Description:="Pack Product")
+                                                                     headerCaption:="Pack Product")
             End Get
         End Property
 
@@ -337,7 +337,7 @@ Partial Public Class ReportDataFactory
         Public Property PackVarietyId(Optional arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(tableName:="cte_ProductDetails_1",
-                                            FieldName:="PackVarietyId")
+                                            parameterName:="PackVarietyId", ifNull:=Nothing)
             End Get
             Set(value As Integer)
                 SetFilter(tableName:="cte_ProductDetails_1",
@@ -360,7 +360,7 @@ Partial Public Class ReportDataFactory
                 Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(SysArgs:=mSysArgs,
                                                                      TableName:="cte_ProductDetails_1",
                                                                      FieldName:="PackVarietyId",
-                                                                     Description:="Pack Variety")
+                                                                     headerCaption:="Pack Variety")
             End Get
         End Property
 
@@ -436,7 +436,7 @@ Partial Public Class ReportDataFactory
         Public Property PackGradeId(Optional arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(tableName:="cte_ProductDetails_1",
-                                            FieldName:="PackGradeId")
+                                            parameterName:="PackGradeId", ifNull:=Nothing)
             End Get
             Set(value As Integer)
                 SetFilter(tableName:="cte_ProductDetails_1",
@@ -459,7 +459,7 @@ Partial Public Class ReportDataFactory
                 Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(SysArgs:=mSysArgs,
                                                                      TableName:="cte_ProductDetails_1",
                                                                      FieldName:="PackGradeId",
-                                                                     Description:="Pack Grade")
+                                                                     headerCaption:="Pack Grade")
             End Get
         End Property
 
@@ -535,7 +535,7 @@ Partial Public Class ReportDataFactory
         Public Property PackProduceId(Optional arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(tableName:="cte_ProductDetails_1",
-                                            FieldName:="PackProduceId")
+                                            parameterName:="PackProduceId", ifNull:=Nothing)
             End Get
             Set(value As Integer)
                 SetFilter(tableName:="cte_ProductDetails_1",
@@ -558,7 +558,7 @@ Partial Public Class ReportDataFactory
                 Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(SysArgs:=mSysArgs,
                                                                      TableName:="cte_ProductDetails_1",
                                                                      FieldName:="PackProduceId",
-                                                                     Description:="Pack Produce")
+                                                                     headerCaption:="Pack Produce")
             End Get
         End Property
 
@@ -635,7 +635,7 @@ Partial Public Class ReportDataFactory
         Public Property PackHandlingUnitId(Optional arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(tableName:="cte_ProductDetails_1",
-                                            FieldName:="HandlingUnitId")
+                                            parameterName:="HandlingUnitId", ifNull:=Nothing)
             End Get
             Set(value As Integer)
                 SetFilter(tableName:="cte_ProductDetails_1",
@@ -659,7 +659,7 @@ Partial Public Class ReportDataFactory
                 Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(SysArgs:=mSysArgs,
                                                                      TableName:="cte_ProductDetails_1",
                                                                      FieldName:="HandlingUnitId",
-                                                                     Description:="Pack Handling Unit")
+                                                                     headerCaption:="Pack Handling Unit")
             End Get
         End Property
 
@@ -841,7 +841,7 @@ Partial Public Class ReportDataFactory
         Public Property PackProductSizeId(Optional arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(tableName:="cte_ProductDetails_1",
-                                            FieldName:="ProductSizeId")
+                                            parameterName:="ProductSizeId", ifNull:=Nothing)
             End Get
             Set(value As Integer)
                 SetFilter(tableName:="cte_ProductDetails_1",
@@ -864,7 +864,7 @@ Partial Public Class ReportDataFactory
                 Return Torvovia.Core.Data.GetDataTableGroupedByFieldName(SysArgs:=mSysArgs,
                                                                      TableName:="cte_ProductDetails_1",
                                                                      FieldName:="ProductSizeId",
-                                                                     Description:="Pack Product Size")
+                                                                     headerCaption:="Pack Product Size")
             End Get
         End Property
 
@@ -940,7 +940,7 @@ Partial Public Class ReportDataFactory
         Public Property PackProductColourId(Optional arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(tableName:="cte_ProductDetails_1",
-                                            FieldName:="ProductColourId")
+                                            parameterName:="ProductColourId", ifNull:=Nothing)
             End Get
             Set(value As Integer)
                 SetFilter("cte_ProductDetails_1", "ProductColourId", Global.System.Data.DbType.Int32,

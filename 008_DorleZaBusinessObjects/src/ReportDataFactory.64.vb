@@ -91,17 +91,17 @@ Partial Public Class ReportDataFactory
                     Dim filter = GetFilterParameter("PartPallet")
                     Dim result As Object = Nothing
                     If filter.FieldValue Is Nothing Then
-                        result = YesNoAnyState.RadReportBoth
+                        result = YesNoAnyState.Any
                     Else
                         If Convert.ToBoolean(filter.FieldValue) = True Then
-                            result = YesNoAnyState.RadReportYes
+                            result = YesNoAnyState.Yes
                         Else
-                            result = YesNoAnyState.RadReportNo
+                            result = YesNoAnyState.No
                         End If
                     End If
-                    Return Nz(result, YesNoAnyState.RadReportBoth)
+                    Return Nz(result, YesNoAnyState.Any)
                 Catch ex As Exception
-                    Return YesNoAnyState.RadReportBoth
+                    Return YesNoAnyState.Any
                 End Try
             End Get
             Set(ByVal value As YesNoAnyState)
@@ -322,29 +322,29 @@ Partial Public Class ReportDataFactory
                     Dim filter = GetFilterParameter("InwardsProduct")
                     Dim result As Object = Nothing
                     If filter.FieldValue Is Nothing Then
-                        result = YesNoAnyState.RadReportBoth
+                        result = YesNoAnyState.Any
                     Else
                         If Convert.ToBoolean(filter.FieldValue) = True Then
-                            result = YesNoAnyState.RadReportYes
+                            result = YesNoAnyState.Yes
                         Else
-                            result = YesNoAnyState.RadReportNo
+                            result = YesNoAnyState.No
                         End If
                     End If
-                    Return Nz(result, YesNoAnyState.RadReportBoth)
+                    Return Nz(result, YesNoAnyState.Any)
                 Catch ex As Exception
-                    Return YesNoAnyState.RadReportBoth
+                    Return YesNoAnyState.Any
                 End Try
             End Get
             Set(ByVal value As YesNoAnyState)
                 ' The description names the direction rather than Yes or No. For example,
-                ' RadReportYes with "=" gives "Inwards Product= Inwards Only".
+                ' Yes with "=" gives "Inwards Product= Inwards Only".
                 Dim descr As String = ""
                 Select Case value
-                    Case YesNoAnyState.RadReportBoth
+                    Case YesNoAnyState.Any
                         descr = "Both"
-                    Case YesNoAnyState.RadReportNo
+                    Case YesNoAnyState.No
                         descr = "Outwards Only"
-                    Case YesNoAnyState.RadReportYes
+                    Case YesNoAnyState.Yes
                         descr = "Inwards Only"
                     Case Else
                         ' Values outside the three named states are shown as their integer, so 5

@@ -370,7 +370,7 @@ Partial Public Class ReportDataFactory
             Get
                 ' An unset lower bound reads back as Constants.EmptyDateValue, not the
                 ' Date.MinValue that TruckLoadDate returns, so test against the matching constant.
-                Return GetFilterValue(ViewTableName, FieldNames.TruckLoadDate, GetFromParameterName(FieldNames.TruckLoadDate), Constants.EmptyDateValue)
+                Return GetFilterValue(ViewTableName, FieldNames.TruckLoadDate, GetFromParameterName(FieldNames.TruckLoadDate), Torvovia.Interfaces.Constants.EmptyDateValue)
             End Get
             Set(ByVal value As Date)
                 ' The bound is stored under the name from GetFromParameterName, separate from the
@@ -386,7 +386,7 @@ Partial Public Class ReportDataFactory
         Public Property ToTruckLoadDate() As Date
             Get
                 ' An unset upper bound reads back as Constants.EmptyDateValue.
-                Return GetFilterValue(ViewTableName, FieldNames.TruckLoadDate, GetToParameterName(FieldNames.TruckLoadDate), Constants.EmptyDateValue)
+                Return GetFilterValue(ViewTableName, FieldNames.TruckLoadDate, GetToParameterName(FieldNames.TruckLoadDate), Torvovia.Interfaces.Constants.EmptyDateValue)
             End Get
             Set(ByVal value As Date)
                 ' Stored under the name from GetToParameterName. The bound is inclusive, so the
@@ -560,7 +560,7 @@ Partial Public Class ReportDataFactory
             Get
                 ' Unset reads back as Constants.EmptyDateValue, not Date.MinValue as DespatchDate
                 ' returns.
-                Return GetFilterValue(ViewTableName, FieldNames.DespatchDate, GetFromParameterName(FieldNames.DespatchDate), Constants.EmptyDateValue)
+                Return GetFilterValue(ViewTableName, FieldNames.DespatchDate, GetFromParameterName(FieldNames.DespatchDate), Torvovia.Interfaces.Constants.EmptyDateValue)
             End Get
             Set(ByVal value As Date)
                 ' Kept under the from-parameter name, so it sits alongside the upper bound and the
@@ -573,7 +573,7 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property ToDespatchDate() As Date
             Get
-                Return GetFilterValue(ViewTableName, FieldNames.DespatchDate, GetToParameterName(FieldNames.DespatchDate), Constants.EmptyDateValue)
+                Return GetFilterValue(ViewTableName, FieldNames.DespatchDate, GetToParameterName(FieldNames.DespatchDate), Torvovia.Interfaces.Constants.EmptyDateValue)
             End Get
             Set(ByVal value As Date)
                 SetFilter(ViewTableName, FieldNames.DespatchDate, DbType.DateTime, value, "<=", "Despatch Date <= " & value.ToShortDateString, GetToParameterName(FieldNames.DespatchDate))

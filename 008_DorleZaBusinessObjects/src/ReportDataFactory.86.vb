@@ -38,7 +38,7 @@ Partial Public Class ReportDataFactory
                 If mSysArgs Is Nothing Then
                     Return Nothing
                 Else
-                    Dim dao As New Suppliers(mSysArgs)
+                    Dim dao As New Supplier(mSysArgs)
                     Return dao.FetchListForComboControl
                 End If
             End Get
@@ -161,7 +161,7 @@ Partial Public Class ReportDataFactory
                 If mSysArgs Is Nothing Then
                     Return Nothing
                 Else
-                    Dim dao As New DorleZa.BusinessObjects.SupplierModules(mSysArgs)
+                    Dim dao As New DorleZa.BusinessObjects.SupplierModule(mSysArgs)
                     Return dao.FetchListForComboControl
                 End If
             End Get
@@ -268,7 +268,7 @@ Partial Public Class ReportDataFactory
                 If mSysArgs Is Nothing Then
                     Return Nothing
                 Else
-                    Dim dao As New CostTypes(mSysArgs)
+                    Dim dao As New CostType(mSysArgs)
                     Return dao.FetchListForComboControl
                 End If
             End Get
@@ -520,7 +520,7 @@ Partial Public Class ReportDataFactory
                 If mSysArgs Is Nothing Then
                     Return Nothing
                 Else
-                    Dim dao As New Products(mSysArgs)
+                    Dim dao As New Product(mSysArgs)
                     Return dao.FetchListForComboControl
                 End If
             End Get
@@ -628,7 +628,7 @@ Partial Public Class ReportDataFactory
                 If mSysArgs Is Nothing Then
                     Return Nothing
                 Else
-                    Dim dao As New PickingMethods(mSysArgs)
+                    Dim dao As New PickingMethod(mSysArgs)
                     Return dao.FetchListForComboControl
                 End If
             End Get

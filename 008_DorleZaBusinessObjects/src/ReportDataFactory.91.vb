@@ -42,7 +42,7 @@ Partial Public Class ReportDataFactory
                 Return values
             End Get
             Set(values As List(Of Object))
-                SetFilter(ViewTableName, "PackagingMaterialSupplierId", DbType.Int32, values)
+                SetFilter(ViewTableName, "PackagingMaterialSupplierId", DbType.Int32, values, "=")
             End Set
         End Property
         ''' <summary>
@@ -58,7 +58,7 @@ Partial Public Class ReportDataFactory
             Else
                 description = String.Empty
             End If
-            SetFilter(ViewTableName, "PackagingMaterialSupplierId", DbType.Int32, values, , description, "PackagingMaterialSupplierId")
+            SetFilter(ViewTableName, "PackagingMaterialSupplierId", DbType.Int32, values, "=", description, "PackagingMaterialSupplierId")
         End Sub
 
         Public Sub SetPackagingMaterialSupplierCode(value As String, description As String, Optional ByVal arithOperator As String = "=")
@@ -247,7 +247,7 @@ Partial Public Class ReportDataFactory
             Set(values As List(Of Object))
                 ' Unlike SetPackrunIds, this setter passes no description and no key name, so use
                 ' SetPackrunIds when a readable description is wanted.
-                SetFilter(ViewTableName, "PackrunId", DbType.Int32, values)
+                SetFilter(ViewTableName, "PackrunId", DbType.Int32, values, "=")
             End Set
         End Property
         ''' <summary>
@@ -265,7 +265,7 @@ Partial Public Class ReportDataFactory
             Else
                 description = String.Empty
             End If
-            SetFilter(ViewTableName, "PackrunId", DbType.Int32, values, , description, "PackrunId")
+            SetFilter(ViewTableName, "PackrunId", DbType.Int32, values, "=", description, "PackrunId")
         End Sub
 
         Public Sub SetPackrunCode(value As String, description As String, Optional ByVal arithOperator As String = "=")
@@ -380,7 +380,7 @@ Partial Public Class ReportDataFactory
                 Return values
             End Get
             Set(values As List(Of Object))
-                SetFilter(ViewTableName, "TypeId", DbType.Int32, values)
+                SetFilter(ViewTableName, "TypeId", DbType.Int32, values, "=")
             End Set
         End Property
 
@@ -406,7 +406,7 @@ Partial Public Class ReportDataFactory
                 Return values
             End Get
             Set(values As List(Of Object))
-                SetFilter(ViewTableName, "Type", DbType.String, values)
+                SetFilter(ViewTableName, "Type", DbType.String, values, "=")
             End Set
         End Property
         Public Sub SetTypeCodes(values As List(Of Object), codes As List(Of Object))
@@ -417,7 +417,7 @@ Partial Public Class ReportDataFactory
             Else
                 description = String.Empty
             End If
-            SetFilter(ViewTableName, "Type", DbType.String, values, , description, "Type")
+            SetFilter(ViewTableName, "Type", DbType.String, values, "=", description, "Type")
         End Sub
         Public Property ThroughputTypeId(Optional ByVal arithOperator As String = "=") As Integer
             Get
@@ -456,7 +456,7 @@ Partial Public Class ReportDataFactory
                 Return values
             End Get
             Set(values As List(Of Object))
-                SetFilter(ViewTableName, "ThroughputTypeId", DbType.Int32, values)
+                SetFilter(ViewTableName, "ThroughputTypeId", DbType.Int32, values, "=")
             End Set
         End Property
         ''' <summary>
@@ -471,7 +471,7 @@ Partial Public Class ReportDataFactory
             Else
                 description = String.Empty
             End If
-            SetFilter(ViewTableName, "ThroughputTypeId", DbType.Int32, values, , description, "ThroughputTypeId")
+            SetFilter(ViewTableName, "ThroughputTypeId", DbType.Int32, values, "=", description, "ThroughputTypeId")
         End Sub
 
         Public Sub SetThroughputTypeCode(value As String, description As String, Optional ByVal arithOperator As String = "=")
@@ -535,7 +535,7 @@ Partial Public Class ReportDataFactory
                 Return values
             End Get
             Set(values As List(Of Object))
-                SetFilter(ViewTableName, "PackrunChargeTypeId", DbType.Int32, values)
+                SetFilter(ViewTableName, "PackrunChargeTypeId", DbType.Int32, values, "=")
             End Set
         End Property
         ''' <summary>
@@ -550,7 +550,7 @@ Partial Public Class ReportDataFactory
             Else
                 description = String.Empty
             End If
-            SetFilter(ViewTableName, "PackrunChargeTypeId", DbType.Int32, values, , description, "PackrunChargeTypeId")
+            SetFilter(ViewTableName, "PackrunChargeTypeId", DbType.Int32, values, "=", description, "PackrunChargeTypeId")
         End Sub
 
         Public Sub SetPackrunChargeTypeDescription(value As String, description As String, Optional ByVal arithOperator As String = "=")
@@ -606,7 +606,7 @@ Partial Public Class ReportDataFactory
                 Return values
             End Get
             Set(values As List(Of Object))
-                SetFilter(ViewTableName, "ProductId", DbType.Int32, values)
+                SetFilter(ViewTableName, "ProductId", DbType.Int32, values, "=")
             End Set
         End Property
     End Class

@@ -1222,8 +1222,8 @@ Partial Public Class ReportDataFactory
         ) As Torvovia.Core.Data.YesNoAnyState
 
             Get
-                ' YnAny is the fallback, so an unset filter reads as Any.
-                Return GetFilterValue(ViewTableName, "Priced", Torvovia.Core.Data.YesNoAnyState.YnAny)
+                ' Any is the fallback, so an unset filter reads as Any.
+                Return GetFilterValue(ViewTableName, "Priced", Torvovia.Core.Data.YesNoAnyState.Any)
             End Get
 
             Set(ByVal value As Torvovia.Core.Data.YesNoAnyState)
@@ -1288,14 +1288,14 @@ Partial Public Class ReportDataFactory
         End Property
 
         ''' <summary>
-        ''' Finalised is a three-way filter on YesNoAnyState, read back as YnAny when unset.
+        ''' Finalised is a three-way filter on YesNoAnyState, read back as Any when unset.
         ''' </summary>
         Public Overloads Property Finalised(
          Optional ByVal arithOperator As String = "="
         ) As Torvovia.Core.Data.YesNoAnyState
 
             Get
-                Return GetFilterValue(ViewTableName, "Finalised", Torvovia.Core.Data.YesNoAnyState.YnAny)
+                Return GetFilterValue(ViewTableName, "Finalised", Torvovia.Core.Data.YesNoAnyState.Any)
             End Get
 
             Set(ByVal value As Torvovia.Core.Data.YesNoAnyState)
@@ -1368,8 +1368,8 @@ Partial Public Class ReportDataFactory
         ) As Torvovia.Core.Data.YesNoAnyState
 
             Get
-                ' YnAny is the fallback, so an unset filter reads as Any.
-                Return GetFilterValue(ViewTableName, "[Sent To Accounts]", Torvovia.Core.Data.YesNoAnyState.YnAny)
+                ' Any is the fallback, so an unset filter reads as Any.
+                Return GetFilterValue(ViewTableName, "[Sent To Accounts]", Torvovia.Core.Data.YesNoAnyState.Any)
             End Get
 
             Set(ByVal value As Torvovia.Core.Data.YesNoAnyState)

@@ -100,9 +100,9 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property ChargeableFreight(Optional ByVal arithOperator As String = "=") As YesNoAnyState
             Get
-                ' Returns YesNoAnyState.All when no ChargeableFreight filter exists, instead of a
+                ' Returns YesNoAnyState.Any when no ChargeableFreight filter exists, instead of a
                 ' numeric or empty default.
-                Return GetFilterValue(ViewTableName, "ChargeableFreight", YesNoAnyState.All)
+                Return GetFilterValue(ViewTableName, "ChargeableFreight", YesNoAnyState.Any)
             End Get
             Set(ByVal value As YesNoAnyState)
                 ' The description carries the enum's numeric value through CInt, not its name. The

@@ -55,9 +55,9 @@ Partial Public Class ReportDataFactory
                 Return codeList
             End Get
             Set(ByVal values As List(Of Object))
-                ' Passes no operator and no description text. Use SetPackrunSupplierModuleIds
+                ' Passes "=" and no description text. Use SetPackrunSupplierModuleIds
                 ' when a readable description is wanted.
-                SetFilter(ViewTableName, FieldNames.PackrunSupplierModuleId, DbType.Int32, values)
+                SetFilter(ViewTableName, FieldNames.PackrunSupplierModuleId, DbType.Int32, values, "=")
             End Set
         End Property
 
@@ -66,7 +66,7 @@ Partial Public Class ReportDataFactory
         ''' the two lists match in length or order. Null codes, an empty list, or codes that
         ''' join to an empty string all leave the description empty. For example, codes {"M1",
         ''' "M2"} give "Packrun Supplier Module = (M1, M2)". The description always shows "="
-        ''' because no operator is passed.
+        ''' because "=" is passed.
         ''' </summary>
         Public Sub SetPackrunSupplierModuleIds(ByVal values As List(Of Object), ByVal codes As List(Of Object))
             Dim content As String
@@ -80,7 +80,7 @@ Partial Public Class ReportDataFactory
             Else
                 content = String.Empty
             End If
-            SetFilter(ViewTableName, FieldNames.PackrunSupplierModuleId, DbType.Int32, values, , content, FieldNames.PackrunSupplierModuleId)
+            SetFilter(ViewTableName, FieldNames.PackrunSupplierModuleId, DbType.Int32, values, "=", content, FieldNames.PackrunSupplierModuleId)
         End Sub
 
         ''' <summary>
@@ -131,7 +131,7 @@ Partial Public Class ReportDataFactory
                 Return codeList
             End Get
             Set(ByVal values As List(Of Object))
-                SetFilter(ViewTableName, FieldNames.ReceiptPlantingId, DbType.Int32, values)
+                SetFilter(ViewTableName, FieldNames.ReceiptPlantingId, DbType.Int32, values, "=")
             End Set
         End Property
 
@@ -148,7 +148,7 @@ Partial Public Class ReportDataFactory
             Else
                 content = String.Empty
             End If
-            SetFilter(ViewTableName, FieldNames.ReceiptPlantingId, DbType.Int32, values, , content, FieldNames.ReceiptPlantingId)
+            SetFilter(ViewTableName, FieldNames.ReceiptPlantingId, DbType.Int32, values, "=", content, FieldNames.ReceiptPlantingId)
         End Sub
 
         ''' <summary>
@@ -194,7 +194,7 @@ Partial Public Class ReportDataFactory
                 Return codeList
             End Get
             Set(ByVal values As List(Of Object))
-                SetFilter(ViewTableName, FieldNames.PackrunPlantingId, DbType.Int32, values)
+                SetFilter(ViewTableName, FieldNames.PackrunPlantingId, DbType.Int32, values, "=")
             End Set
         End Property
 
@@ -211,7 +211,7 @@ Partial Public Class ReportDataFactory
             Else
                 content = String.Empty
             End If
-            SetFilter(ViewTableName, FieldNames.PackrunPlantingId, DbType.Int32, values, , content, FieldNames.PackrunPlantingId)
+            SetFilter(ViewTableName, FieldNames.PackrunPlantingId, DbType.Int32, values, "=", content, FieldNames.PackrunPlantingId)
         End Sub
 
         Public Sub SetCustomerId(ByVal value As Integer, ByVal description As String, Optional ByVal arithOperator As String = "=")
@@ -254,7 +254,7 @@ Partial Public Class ReportDataFactory
                 Return codeList
             End Get
             Set(ByVal values As List(Of Object))
-                SetFilter(ViewTableName, FieldNames.CustomerID, DbType.Int32, values)
+                SetFilter(ViewTableName, FieldNames.CustomerID, DbType.Int32, values, "=")
             End Set
         End Property
 
@@ -271,7 +271,7 @@ Partial Public Class ReportDataFactory
             Else
                 content = String.Empty
             End If
-            SetFilter(ViewTableName, FieldNames.CustomerID, DbType.Int32, values, , content, FieldNames.CustomerID)
+            SetFilter(ViewTableName, FieldNames.CustomerID, DbType.Int32, values, "=", content, FieldNames.CustomerID)
         End Sub
 
         Public Sub SetOrderId(ByVal value As Integer, ByVal description As String, Optional ByVal arithOperator As String = "=")
@@ -313,7 +313,7 @@ Partial Public Class ReportDataFactory
                 Return codeList
             End Get
             Set(ByVal values As List(Of Object))
-                SetFilter(ViewTableName, FieldNames.OrderID, DbType.Int32, values)
+                SetFilter(ViewTableName, FieldNames.OrderID, DbType.Int32, values, "=")
             End Set
         End Property
 
@@ -330,7 +330,7 @@ Partial Public Class ReportDataFactory
             Else
                 content = String.Empty
             End If
-            SetFilter(ViewTableName, FieldNames.OrderID, DbType.Int32, values, , content, FieldNames.OrderID)
+            SetFilter(ViewTableName, FieldNames.OrderID, DbType.Int32, values, "=", content, FieldNames.OrderID)
         End Sub
 
         Public Sub SetDespatchId(ByVal value As Integer, ByVal description As String, Optional ByVal arithOperator As String = "=")
@@ -373,7 +373,7 @@ Partial Public Class ReportDataFactory
                 Return codeList
             End Get
             Set(ByVal values As List(Of Object))
-                SetFilter(ViewTableName, FieldNames.DespatchID, DbType.Int32, values)
+                SetFilter(ViewTableName, FieldNames.DespatchID, DbType.Int32, values, "=")
             End Set
         End Property
 
@@ -390,7 +390,7 @@ Partial Public Class ReportDataFactory
             Else
                 content = String.Empty
             End If
-            SetFilter(ViewTableName, FieldNames.DespatchID, DbType.Int32, values, , content, FieldNames.DespatchID)
+            SetFilter(ViewTableName, FieldNames.DespatchID, DbType.Int32, values, "=", content, FieldNames.DespatchID)
         End Sub
 
 #End Region

@@ -294,7 +294,7 @@ Partial Public Class ReportDataFactory
             Me.SetFilter("cte_ProductDetails_1", "PickingMethodId", DbType.Int32, values, "=", idList, "PackPickingMethodId")
         End Sub
         ''' <summary>
-        ''' The stored value is read back as a three-way state: no value gives Dontcare, a value
+        ''' The stored value is read back as a three-way state: no value gives Any, a value
         ''' that converts to True gives Yes, anything else that converts gives No. The operator
         ''' argument is used only by the setter.
         ''' </summary>
@@ -307,7 +307,7 @@ Partial Public Class ReportDataFactory
                     ' Convert the parameter value into the corresponding YesNoAnyState enumeration
                     Dim stateValue As Object = Nothing
                     If filterParameter.fieldValue Is Nothing Then
-                        stateValue = YesNoAnyState.Dontcare
+                        stateValue = YesNoAnyState.Any
 
                     Else
                         If Convert.ToBoolean(filterParameter.fieldvalue) Then
@@ -318,10 +318,10 @@ Partial Public Class ReportDataFactory
 
                     End If
 
-                    Return Nz(Of YesNoAnyState)(stateValue, YesNoAnyState.Dontcare)
+                    Return Nz(Of YesNoAnyState)(stateValue, YesNoAnyState.Any)
 
                 Catch ex As Exception
-                    Return YesNoAnyState.Dontcare
+                    Return YesNoAnyState.Any
 
                 End Try
             End Get

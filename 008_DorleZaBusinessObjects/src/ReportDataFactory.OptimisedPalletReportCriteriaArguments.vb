@@ -49,7 +49,7 @@ Partial Public Class ReportDataFactory
 
         ''' <summary>
         ''' The getter turns the stored filter back into a tri-state. Any failure reads as
-        ''' YesNoAnyState.Nothing (Any). That includes a missing parameter, where reading
+        ''' YesNoAnyState.Any. That includes a missing parameter, where reading
         ''' FieldValue throws, and a value Convert.ToBoolean cannot convert, such as the string
         ''' "maybe".
         ''' </summary>
@@ -60,8 +60,8 @@ Partial Public Class ReportDataFactory
                     Dim yesNoAnyStateValue As Object = Nothing
                     If filterParameter.FieldValue Is Nothing Then
                         ' No value has been selected for the filter, e.g. Any.
-                        ' In that case we return Torvovia.Core.Data.YesNoAnyState.Nothing as the yes/no/any value.
-                        yesNoAnyStateValue = Torvovia.Core.Data.YesNoAnyState.Nothing
+                        ' In that case we return Torvovia.Core.Data.YesNoAnyState.Any as the yes/no/any value.
+                        yesNoAnyStateValue = Torvovia.Core.Data.YesNoAnyState.Any
                     Else
                         ' Convert.ToBoolean accepts True/False, "True"/"False" and numbers.
                         ' Any nonzero number reads as Yes, and 0 reads as No.
@@ -72,17 +72,17 @@ Partial Public Class ReportDataFactory
                             yesNoAnyStateValue = Torvovia.Core.Data.YesNoAnyState.No
                         End If
                     End If
-                    Return Torvovia.Core.Util.Nz(Of YesNoAnyState)(yesNoAnyStateValue, Torvovia.Core.Data.YesNoAnyState.Nothing)
+                    Return Torvovia.Core.Util.Nz(Of YesNoAnyState)(yesNoAnyStateValue, Torvovia.Core.Data.YesNoAnyState.Any)
                 Catch ex As Exception
-                    Return YesNoAnyState.Nothing
+                    Return YesNoAnyState.Any
                 End Try
             End Get
             Set(ByVal value As YesNoAnyState)
                 Dim description As String = ""
-                ' Nothing, No and Yes map to "Both", "Outwards Only" and "Inwards Only", so
+                ' Any, No and Yes map to "Both", "Outwards Only" and "Inwards Only", so
                 ' Yes means inward product only. Any other value shows its own name.
                 Select Case value
-                    Case YesNoAnyState.Nothing
+                    Case YesNoAnyState.Any
                         description = "Both"
                     Case YesNoAnyState.No
                         description = "Outwards Only"

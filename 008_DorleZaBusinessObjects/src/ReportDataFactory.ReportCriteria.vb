@@ -425,14 +425,14 @@ Partial Public Class ReportDataFactory
             Get
                 ' With no stored filter the getter reports ANY, so an unset criterion covers
                 ' both inwards and outwards product.
-                Return MyBase.GetFilterValue(Of YesNoAnyState)(ViewTableName, FieldNames.InwardsProduct, YesNoAnyState.ANY)
+                Return MyBase.GetFilterValue(Of YesNoAnyState)(ViewTableName, FieldNames.InwardsProduct, YesNoAnyState.Any)
             End Get
             Set(value As YesNoAnyState)
                 Dim captionText As String = ""
                 Select Case value
-                    Case YesNoAnyState.ANY : captionText = "Both"
-                    Case YesNoAnyState.NO : captionText = "Outwards Only"
-                    Case YesNoAnyState.YES : captionText = "Inwards Only"
+                    Case YesNoAnyState.Any : captionText = "Both"
+                    Case YesNoAnyState.No : captionText = "Outwards Only"
+                    Case YesNoAnyState.Yes : captionText = "Inwards Only"
                     ' A value outside the three named states is captioned with its numeric
                     ' value instead of a word.
                     Case Else : captionText = Convert.ToString(CInt(value))

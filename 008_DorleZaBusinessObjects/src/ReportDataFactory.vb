@@ -49,7 +49,7 @@ Partial Public Class ReportDataFactory
         ' example a]b becomes [a]]b]. GROUP BY gives one row per value, with all NULLs in one
         ' row, and ORDER BY sorts them.
         Dim sql = "SELECT [" & columnName.Replace("]", "]]") & "] FROM vw_CustomBinList GROUP BY [" & columnName.Replace("]", "]]") & "] ORDER BY [" & columnName.Replace("]", "]]") & "]"
-        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql, Nothing)
+        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql)
         ' The returned column carries the unquoted name, so it is looked up by columnName as
         ' given. This lookup returns Nothing if the query's column name differs from
         ' columnName.
@@ -90,7 +90,7 @@ Partial Public Class ReportDataFactory
         ' Same distinct-value query as the inwards pallet list, over vw_DespatchDetailsReport,
         ' and only String columns get addItem.
         Dim sql = "SELECT [" & columnName.Replace("]", "]]") & "] FROM vw_DespatchDetailsReport GROUP BY [" & columnName.Replace("]", "]]") & "] ORDER BY [" & columnName.Replace("]", "]]") & "]"
-        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql, Nothing)
+        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql)
         Dim dataType = data.Columns(columnName).DataType.Name
         Select Case dataType
             Case "String"
@@ -108,7 +108,7 @@ Partial Public Class ReportDataFactory
 
     Public Shared Function GetInventorySummaryDataSourceByColumn(ByVal sysArgs As ISystemArguments, ByVal columnName As String, Optional ByVal addItem As Torvovia.Interfaces.Constants.addItemIndex = Torvovia.Interfaces.Constants.addItemIndex.none) As DataTable
         Dim sql = "SELECT [" & columnName.Replace("]", "]]") & "] FROM vw_InventorySummaryReport GROUP BY [" & columnName.Replace("]", "]]") & "] ORDER BY [" & columnName.Replace("]", "]]") & "]"
-        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql, Nothing)
+        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql)
         Dim dataType = data.Columns(columnName).DataType.Name
         Select Case dataType
             Case "String"
@@ -128,7 +128,7 @@ Partial Public Class ReportDataFactory
         ' Column names with spaces, such as Total Packs, must be passed without brackets,
         ' because brackets are added here.
         Dim sql = "SELECT [" & columnName.Replace("]", "]]") & "] FROM vw_DespatchedProductMismatchReport GROUP BY [" & columnName.Replace("]", "]]") & "] ORDER BY [" & columnName.Replace("]", "]]") & "]"
-        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql, Nothing)
+        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql)
         Dim dataType = data.Columns(columnName).DataType.Name
         Select Case dataType
             Case "String"
@@ -160,7 +160,7 @@ Partial Public Class ReportDataFactory
 
     Public Shared Function GetOrderMarshallingReportDataSourceByColumn(ByVal sysArgs As ISystemArguments, ByVal columnName As String, Optional ByVal addItem As Torvovia.Interfaces.Constants.addItemIndex = Torvovia.Interfaces.Constants.addItemIndex.none) As DataTable
         Dim sql = "SELECT [" & columnName.Replace("]", "]]") & "] FROM vw_OrderMarshallingReport GROUP BY [" & columnName.Replace("]", "]]") & "] ORDER BY [" & columnName.Replace("]", "]]") & "]"
-        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql, Nothing)
+        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql)
         Dim dataType = data.Columns(columnName).DataType.Name
         Select Case dataType
             Case "String"
@@ -176,7 +176,7 @@ Partial Public Class ReportDataFactory
 
     Public Shared Function GetOrderMarshallingReportDataSource(ByVal sysArgs As ISystemArguments, ByVal transaction As DbTransaction, ByVal args As OrderMarshallingReportCriteriaArguments) As DataTable
 
-        Dim appReg As Registry = Registry.AppReg(sysArgs, transaction)
+        Dim appReg As DorleZa.RegistryWrappers.AppRegistryWraper = Registry.AppReg(sysArgs, transaction)
         ' The setting is read once per call, through the same transaction as the report query.
         Dim facilityColumns As Boolean = appReg.EnableFacilityOnOrderLine
         Dim columnList As String = String.Empty
@@ -210,7 +210,7 @@ Partial Public Class ReportDataFactory
 
     Public Shared Function GetPackagingSummaryDataSourceByColumn(ByVal sysArgs As ISystemArguments, ByVal columnName As String, Optional ByVal addItem As Torvovia.Interfaces.Constants.addItemIndex = Torvovia.Interfaces.Constants.addItemIndex.none) As DataTable
         Dim sql = "SELECT [" & columnName.Replace("]", "]]") & "] FROM vw_PackagingSummary GROUP BY [" & columnName.Replace("]", "]]") & "] ORDER BY [" & columnName.Replace("]", "]]") & "]"
-        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql, Nothing)
+        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql)
         Dim dataType = data.Columns(columnName).DataType.Name
         Select Case dataType
             Case "String"
@@ -251,7 +251,7 @@ Partial Public Class ReportDataFactory
 
     Public Shared Function GetInvoiceSummaryReportDataSourceByColumn(ByVal sysArgs As ISystemArguments, ByVal columnName As String, Optional ByVal addItem As Torvovia.Interfaces.Constants.addItemIndex = Torvovia.Interfaces.Constants.addItemIndex.none) As DataTable
         Dim sql = "SELECT [" & columnName.Replace("]", "]]") & "] FROM vw_InvoiceSummaryReportFromInvoiceObject GROUP BY [" & columnName.Replace("]", "]]") & "] ORDER BY [" & columnName.Replace("]", "]]") & "]"
-        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql, Nothing)
+        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql)
         Dim dataType = data.Columns(columnName).DataType.Name
         Select Case dataType
             Case "String"
@@ -268,7 +268,7 @@ Partial Public Class ReportDataFactory
 
     Public Shared Function GetInwardsReceiptReportDataSourceByColumn(ByVal sysArgs As ISystemArguments, ByVal columnName As String, Optional ByVal addItem As Torvovia.Interfaces.Constants.addItemIndex = Torvovia.Interfaces.Constants.addItemIndex.none) As DataTable
         Dim sql = "SELECT [" & columnName.Replace("]", "]]") & "] FROM vw_InwardsReceiptReport GROUP BY [" & columnName.Replace("]", "]]") & "] ORDER BY [" & columnName.Replace("]", "]]") & "]"
-        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql, Nothing)
+        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql)
         Dim dataType = data.Columns(columnName).DataType.Name
         Select Case dataType
             Case "String"
@@ -288,7 +288,7 @@ Partial Public Class ReportDataFactory
 
     Public Shared Function GetStockTakeDataSourceByColumn(ByVal sysArgs As ISystemArguments, ByVal columnName As String, Optional ByVal addItem As Torvovia.Interfaces.Constants.addItemIndex = Torvovia.Interfaces.Constants.addItemIndex.none) As DataTable
         Dim sql = "SELECT [" & columnName.Replace("]", "]]") & "] FROM vw_StockTakeView GROUP BY [" & columnName.Replace("]", "]]") & "] ORDER BY [" & columnName.Replace("]", "]]") & "]"
-        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql, Nothing)
+        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql)
         Dim dataType = data.Columns(columnName).DataType.Name
         Select Case dataType
             Case "String"
@@ -306,7 +306,7 @@ Partial Public Class ReportDataFactory
 
     Public Shared Function GetContractInvoiceSummaryDataSourceByColumn(ByVal sysArgs As ISystemArguments, ByVal columnName As String, Optional ByVal addItem As Torvovia.Interfaces.Constants.addItemIndex = Torvovia.Interfaces.Constants.addItemIndex.none) As DataTable
         Dim sql = "SELECT [" & columnName.Replace("]", "]]") & "] FROM vw_ContractInvoiceSummary GROUP BY [" & columnName.Replace("]", "]]") & "] ORDER BY [" & columnName.Replace("]", "]]") & "]"
-        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql, Nothing)
+        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql)
         Dim dataType = data.Columns(columnName).DataType.Name
         Select Case dataType
             Case "String"
@@ -336,7 +336,7 @@ Partial Public Class ReportDataFactory
 
     Public Shared Function GetPackrunReportDataSourceByColumn(ByVal sysArgs As ISystemArguments, ByVal columnName As String, Optional ByVal addItem As Torvovia.Interfaces.Constants.addItemIndex = Torvovia.Interfaces.Constants.addItemIndex.none) As DataTable
         Dim sql = "SELECT [" & columnName.Replace("]", "]]") & "] FROM vw_PackrunReport GROUP BY [" & columnName.Replace("]", "]]") & "] ORDER BY [" & columnName.Replace("]", "]]") & "]"
-        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql, Nothing)
+        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql)
         Dim dataType = data.Columns(columnName).DataType.Name
         Select Case dataType
             Case "String"
@@ -399,7 +399,7 @@ Partial Public Class ReportDataFactory
             ' This lookup is built with no transaction, whatever transaction was passed to
             ' this method.
             Dim vPckGraders As New vw_PackrunGraderCodes(sysArgs, Nothing)
-            Dim fieldNameMap As Dictionary(Of String, String) = vPckGraders.GetFieldnameLookupDictionary("GraderCode", "GraderDescription")
+            Dim fieldNameMap As Dictionary(Of String, String) = vPckGraders.GetFieldnameLookupDictionary({"GraderCode", "GraderDescription"})
             Dim keyFieldNameMap As Tuple(Of String, String, Type) = vPckGraders.GetKeyFieldnameMap("PackrunId")
             ' Grader values are added after the main query, using PackrunId as the key and
             ' ListAsDataTable as the loader, so pckdt must still hold the PackrunId column.
@@ -414,7 +414,7 @@ Partial Public Class ReportDataFactory
 
     Public Shared Function GetPaymentSummaryReportDataSourceByColumn(ByVal sysArgs As ISystemArguments, ByVal columnName As String, Optional ByVal addItem As Torvovia.Interfaces.Constants.addItemIndex = Torvovia.Interfaces.Constants.addItemIndex.none) As DataTable
         Dim sql = "SELECT [" & columnName.Replace("]", "]]") & "] FROM vw_PaymentSummaryReport GROUP BY [" & columnName.Replace("]", "]]") & "] ORDER BY [" & columnName.Replace("]", "]]") & "]"
-        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql, Nothing)
+        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql)
         Dim dataType = data.Columns(columnName).DataType.Name
         Select Case dataType
             Case "String"
@@ -431,7 +431,7 @@ Partial Public Class ReportDataFactory
 
     Public Shared Function GetInternalSalesReportDataSourceByColumn(ByVal sysArgs As ISystemArguments, ByVal columnName As String, Optional ByVal addItem As Torvovia.Interfaces.Constants.addItemIndex = Torvovia.Interfaces.Constants.addItemIndex.none) As DataTable
         Dim sql = "SELECT [" & columnName.Replace("]", "]]") & "] FROM vw_InternalSalesReport GROUP BY [" & columnName.Replace("]", "]]") & "] ORDER BY [" & columnName.Replace("]", "]]") & "]"
-        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql, Nothing)
+        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql)
         Dim dataType = data.Columns(columnName).DataType.Name
         Select Case dataType
             Case "String"
@@ -476,7 +476,7 @@ Partial Public Class ReportDataFactory
 
     Public Shared Function GetSupplierDeductionsSummaryDataSourceByColumn(ByVal sysArgs As ISystemArguments, ByVal columnName As String, Optional ByVal addItem As Torvovia.Interfaces.Constants.addItemIndex = Torvovia.Interfaces.Constants.addItemIndex.none) As DataTable
         Dim sql = "SELECT [" & columnName.Replace("]", "]]") & "] FROM vw_GrowerDeductionsSummary GROUP BY [" & columnName.Replace("]", "]]") & "] ORDER BY [" & columnName.Replace("]", "]]") & "]"
-        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql, Nothing)
+        Dim data = sysArgs.DalvaVanProvider.ExecuteDataTable(sql)
         Dim dataType = data.Columns(columnName).DataType.Name
         Select Case dataType
             Case "String"

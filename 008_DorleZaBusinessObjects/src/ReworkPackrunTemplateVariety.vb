@@ -1046,7 +1046,7 @@ Public Class ReworkPackrunTemplateVariety
 
                 Catch ex As Exception
                     If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
-                        Return New MethodResult(CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
+                        Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Rework Packrun Template Variety' Record: " & ex.Message, ex)
                 End Try

@@ -1068,6 +1068,13 @@ Public Class ReworkResult : Inherits BaseBusinessClass
         ''' Still saleable and unchanged from original price/pallet scan
         ''' </summary>
         Unchanged = 3
+
+        ''' <summary>
+        ''' Removed from the rework run when the pack is transferred
+        ''' </summary>
+        TransferPack = 5 ' value not given by any caller
+
+        Waste = Wasted
     End Enum
 
 

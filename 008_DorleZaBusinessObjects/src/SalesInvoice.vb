@@ -1513,7 +1513,7 @@ Public Class SalesInvoice
         ' The filter uses the column name DespatchID, so this view must expose a column of
         ' that name. The same applies to the two summary tables below.
         Dim sqlLines As String = "SELECT DespatchID, ProductId, FruitPerPack, Weight, Quantity, OrderLineID FROM vw_DespatchLinesForUpdate"
-        Dim db As Torvovia.Core.IApplicationDb = CType(Me.mSysArgs, Torvovia.Core.SystemArguments).Db
+        Dim db As Microsoft.Practices.EnterpriseLibrary.Data.Database = CType(Me.mSysArgs, Torvovia.Core.SystemArguments).Db
         Dim filterArgs As New List(Of IFilterParameter)
         filterArgs.Add(New FilterParameter(FieldNames.DespatchId, DbType.Int32, nDespatchID))
         Dim sqlWhere As String = CreateWhereFromArrayList(filterArgs)
@@ -1530,7 +1530,7 @@ Public Class SalesInvoice
 
     Public Function GetDespatchHandlingUnits(ByVal nDespatchID As Integer) As DataTable
         Dim sqlHandlingUnits As String = "SELECT HandlingUnitID, Quantity, ChargeRate AS [Charge Rate] FROM dbo.DespatchHandlingUnitSummary"
-        Dim db As Torvovia.Core.IApplicationDb = CType(Me.mSysArgs, Torvovia.Core.SystemArguments).Db
+        Dim db As Microsoft.Practices.EnterpriseLibrary.Data.Database = CType(Me.mSysArgs, Torvovia.Core.SystemArguments).Db
         Dim filterArgs As New List(Of IFilterParameter)
         filterArgs.Add(New FilterParameter(FieldNames.DespatchId, DbType.Int32, nDespatchID))
         Dim sqlWhere As String = CreateWhereFromArrayList(filterArgs)
@@ -1547,7 +1547,7 @@ Public Class SalesInvoice
 
     Public Function GetDespatchPallets(ByVal nDespatchID As Integer) As DataTable
         Dim sqlPallets As String = "SELECT PalletTypeID, Quantity, ChargeRate AS [Charge Rate] FROM dbo.DespatchPalletSummary"
-        Dim db As Torvovia.Core.IApplicationDb = CType(Me.mSysArgs, Torvovia.Core.SystemArguments).Db
+        Dim db As Microsoft.Practices.EnterpriseLibrary.Data.Database = CType(Me.mSysArgs, Torvovia.Core.SystemArguments).Db
         Dim filterArgs As New List(Of IFilterParameter)
         filterArgs.Add(New FilterParameter(FieldNames.DespatchId, DbType.Int32, nDespatchID))
         Dim sqlWhere As String = CreateWhereFromArrayList(filterArgs)

@@ -31,7 +31,7 @@ Public Class SalesInvoiceBatchQuantitiesUpdater
         dbConnection.Open()
         dbTransaction = dbConnection.BeginTransaction()
         Try
-            Dim vwSalesInvoiceLines As New vw_SalesInvoiceLineByProductAttribute(_sysargs)
+            Dim vwSalesInvoiceLines As New vw_SalesInvoiceLineByProductAttribute(_sysargs, dbTransaction)
             Dim FA As New FilterArguments
             ' The enum member name is used as the column name, so each member must match a
             ' column of the view.

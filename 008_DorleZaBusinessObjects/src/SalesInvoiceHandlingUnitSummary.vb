@@ -19,6 +19,7 @@ Imports Torvovia.Interfaces
 #Region " Private Data "
     Public SkipDbUniquesness As Boolean
     Private Const ConcurrencyErrorMessage As String = "This record has been modified by another user."
+    Private Const ConcurTimeStampFieldName As String = FieldNames.ConcurTimeStamp
     ''' <summary>
     ''' ListAsDataTable uses this with LIST_SQL_ORDER_BY when OptionalStringArgument is empty;
     ''' SalesInvoiceID is returned as [Sales Invoice].

@@ -217,8 +217,8 @@ Imports System.ComponentModel
 		Set(ByVal value As Date)
 			' Date.MinValue is normalised to EmptyDateValue. Only EmptyDateValue counts as not
 			' deleted; any other date, even a future one, sets RecordIsDeleted.
-			If value = Date.MinValue Then value = Constants.EmptyDateValue
-			If value = Constants.EmptyDateValue Then Me.RecordIsDeleted = False Else RecordIsDeleted = True
+			If value = Date.MinValue Then value = Torvovia.Interfaces.Constants.EmptyDateValue
+			If value = Torvovia.Interfaces.Constants.EmptyDateValue Then Me.RecordIsDeleted = False Else RecordIsDeleted = True
 			mDataRow(FieldNames.DeletedDate) = value
 		End Set
 	End Property
@@ -248,7 +248,7 @@ Imports System.ComponentModel
 		' Stamped from the local clock. The INSERT below does not send CreatedDateTime, so
 		' this value exists only in memory until the record is reopened.
 		mDataRow(FieldNames.CreatedDateTime) = Date.Now
-		mDataRow(FieldNames.DeletedDate) = Constants.EmptyDateValue
+		mDataRow(FieldNames.DeletedDate) = Torvovia.Interfaces.Constants.EmptyDateValue
 	End Sub
 #End Region
 
@@ -770,7 +770,7 @@ Imports System.ComponentModel
 		Dim originalDeletedDate = busObj.DeletedDate.AddMinutes(-1)
 		' Setting EmptyDateValue clears RecordIsDeleted through the property setter before the
 		' save.
-		busObj.DeletedDate = Constants.EmptyDateValue
+		busObj.DeletedDate = Torvovia.Interfaces.Constants.EmptyDateValue
 		result = busObj.SaveRecord()
 		If result.Result <> IMethodResult.MethodResultStatus.Good Then Throw New ApplicationException(result.ErrorMessage)
 		ReActivateChildRecords(value, originalDeletedDate)
@@ -1219,7 +1219,7 @@ End Function
 			OldId = ID
 			mbIsNew = CInt(mDataRow(FieldNames.ServiceInvoiceTemplateLineProductId)) = 0
 			' Recomputed from the date, using the same rule as the DeletedDate setter.
-			Me.RecordIsDeleted = Me.DeletedDate <> Constants.EmptyDateValue
+			Me.RecordIsDeleted = Me.DeletedDate <> Torvovia.Interfaces.Constants.EmptyDateValue
 		End Set
 	End Property
 
@@ -1356,7 +1356,7 @@ End Function
 
 			' Table Column: DeletedDate
 			_datColumn = New DataColumn(FieldNames.DeletedDate, GetType(Date))
-			_datColumn.DefaultValue = Constants.EmptyDateValue
+			_datColumn.DefaultValue = Torvovia.Interfaces.Constants.EmptyDateValue
 			.Columns.Add(_datColumn)
 
 			' Table Column: CreatedDateTime

@@ -212,6 +212,8 @@ Public Class ServiceInvoiceType
         InwardsInvoice = 2
         PackrunInvoice = 1000
         DailyChargeInvoice = 2000
+        ' The despatch-based customer invoice, as callers name it
+        CustomerInvoice = ServiceInvoice
     End Enum
 #End Region
 #Region "IFilterArguments"

@@ -71,7 +71,7 @@ Public Class StarNetClient
         Dim list As New List(Of String)
 
         ' Splits out all full messages from the message buffer and returns them as an array of full message strings
-        Dim msgs = data.Split(New Char() {ControlChars.Stx}, System.StringSplitOptions.RemoveEmptyEntries)
+        Dim msgs = data.Split(New Char() {ChrW(2)}, System.StringSplitOptions.RemoveEmptyEntries)
 
         ' Reached only when data is made up solely of STX characters. Text without STX comes back
         ' as a single element and is handled in the loop below.
@@ -88,7 +88,7 @@ Public Class StarNetClient
             If Not String.IsNullOrEmpty(msg) Then
                 ' STX "ok" ETX STX "par" returns ["ok"] and buffers "par". A following "t" ETX
                 ' then yields "part". When several pieces lack ETX, only the last one is kept.
-                If msg.EndsWith(ControlChars.Etx) Then
+                If msg.EndsWith(ChrW(3)) Then
                     ' Remove the ETX character off the end
                     msg = msg.Substring(0, msg.Length - 1)
                     list.Add(msg)
@@ -107,7 +107,7 @@ Public Class StarNetClient
     ''' E.g. "*|9" goes out as STX "*|9" ETX.
     ''' </summary>
     Public Shared Function WrapSendMessage(ByVal message As String) As String
-        Return ControlChars.Stx & message & ControlChars.Etx
+        Return ChrW(2) & message & ChrW(3)
     End Function
     Public Overrides Sub SendDataAsync(ByVal data As String)
         MyBase.SendDataAsync(WrapSendMessage(data), TextEncoding)

@@ -55,7 +55,7 @@ Public Class SubProductPackingHelper
                     ValidateLabelPrinterDefault(packJob, appUserId, tran)
                 End If
 
-                If Not pack.CreatePacks(packJob, unitQty, packNumbers, errMsg, packJob.Product.Weight, tran:=tran) Then
+                If Not pack.CreatePacks(packJob, unitQty, packNumbers, errMsg, packJob.Product.Weight, -1, PackStatus.PackStatusIndex.Instore, tran) Then
                     Throw New Exception(errMsg)
                 End If
 

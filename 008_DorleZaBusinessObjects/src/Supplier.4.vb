@@ -196,7 +196,7 @@ Partial Public Class Supplier
 
   Protected Overrides Function DeleteChildren(ByVal value As Object, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As IMethodResult
     Try
-      Dim objChild As IBusinessObject
+      Dim objChild As Torvovia.Interfaces.IDataObject
       Dim objMethodResult As IMethodResult
 
       ' Children are deleted in this order, and the first result that is not Pass is returned at

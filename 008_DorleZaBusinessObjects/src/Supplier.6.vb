@@ -270,7 +270,7 @@ Partial Public Class Supplier
 			' A Nothing or empty list adds no filter, so every supplier matching the date is
 			' returned.
 			If (Not value Is Nothing AndAlso value.Count > 0) Then
-				.Item("=") = value
+				.DebtorIds("=") = value
 			End If
 		End With
 		Return Me.FetchListForComboControl(CType(sqlParams, Torvovia.Interfaces.IFilterArguments))

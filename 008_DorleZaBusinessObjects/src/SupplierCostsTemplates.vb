@@ -1441,7 +1441,7 @@ Public Class SupplierCostsTemplates : Inherits BaseBusinessClass
         ' get rows in database
         Dim supplierCostsTemplateIdsInDatabase = ListAsDataTableBySupplierId(supplierId, Now).AsEnumerable().Select(Function(row) row.NzInt("OperationalCostTemplateId")).ToList()
         ' remove rows no longer required
-        For Each id In supplierCostsTemplateIdsInDatabase.Except(operationalCostTemplateIds.ConvertAll(Function(id) CInt(id)))
+        For Each id As Integer In supplierCostsTemplateIdsInDatabase.Except(operationalCostTemplateIds.ConvertAll(Function(o) CInt(o)))
             ' These instances are built from mSysArgs alone and are not given this object's
             ' transaction.
             Dim aSupplierCostsTemplates As New SupplierCostsTemplates(mSysArgs)
@@ -1456,7 +1456,7 @@ Public Class SupplierCostsTemplates : Inherits BaseBusinessClass
             End If
         Next
         ' add new records
-        For Each id In operationalCostTemplateIds.ConvertAll(Function(id) CInt(id)).Except(supplierCostsTemplateIdsInDatabase)
+        For Each id As Integer In operationalCostTemplateIds.ConvertAll(Function(o) CInt(o)).Except(supplierCostsTemplateIdsInDatabase)
             Dim aSupplierCostsTemplates As New SupplierCostsTemplates(mSysArgs)
             aSupplierCostsTemplates.AddNew()
             aSupplierCostsTemplates.SupplierId = supplierId

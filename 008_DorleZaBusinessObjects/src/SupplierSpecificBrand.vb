@@ -81,6 +81,10 @@ Public Class SupplierSpecificBrand
         Return RecordCount(ParentFilterArguments("SupplierId", value, deletedDate))
     End Function
 
+    Public Function ListAsSupplierSpecificBrandsBySupplierId(ByVal value As Integer, ByVal deletedDate As DateTime) As List(Of SupplierSpecificBrand)
+        Return ListAs(Of SupplierSpecificBrand)(ParentFilterArguments("SupplierId", value, deletedDate))
+    End Function
+
     Protected Overrides Sub mDataTableInit()
         mDataTable = New DataTable
         With mDataTable

@@ -1499,7 +1499,7 @@ Public Class SupplierToPalletType
 
         Public Property [ConcurTimeStamp](Optional arithOperator As String = "=") As Byte()
             Get
-                Return GetFilterValue(Of Byte())(TABLE_NAME, FieldNames.ConcurTimeStamp)
+                Return GetFilterValue(Of Byte())(TABLE_NAME, FieldNames.ConcurTimeStamp, Nothing)
             End Get
             Set(ByVal Value As Byte())
                 SetFilter(TABLE_NAME, FieldNames.ConcurTimeStamp, DbType.Binary, Value, arithOperator)

@@ -29,6 +29,33 @@ Public MustInherit Class TcpClientBase
         End Get
     End Property
 
+    Public ReadOnly Property ListenIP As String
+        Get
+            Return _ip
+        End Get
+    End Property
+
+    Public ReadOnly Property ListenPort As Integer
+        Get
+            Return _port
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' True from StartClientAsync until the connection closes or StopClientAsync is called.
+    ''' </summary>
+    Public ReadOnly Property IsClientStarted As Boolean
+        Get
+            Return _state <> ConnectionState.Closed
+        End Get
+    End Property
+
+    Public ReadOnly Property IsConnected As Boolean
+        Get
+            Return _state = ConnectionState.Open
+        End Get
+    End Property
+
     Private Sub SetState(ByVal value As ConnectionState)
         _state = value
         RaiseEvent ConnectionStateChanged(Me, value)

@@ -816,7 +816,7 @@ Partial Public Class TemperatureSet
           ' other failure gets the generic message with the exception text.
           If TypeOf ex Is SqlClient.SqlException Then
             If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
-              Return New MethodResult(CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
+              Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
           End If
           Return New MethodResult("Error Deleting 'Temperature Set' Record: " & ex.Message, ex)

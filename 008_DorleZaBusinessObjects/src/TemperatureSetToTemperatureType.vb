@@ -402,10 +402,10 @@ Inherits BaseBusinessClass
 
     Dim methodResult = New MethodResult
 
-    Dim ourAction As IObjectEvents.zalbeRexAction = IREvents.Update
+    Dim ourAction As IObjectEvents.zalbeRexAction = IObjectEvents.zalbeRexAction.Update
 
     If mbIsNew Then
-      ourAction = IREvents.Insert
+      ourAction = IObjectEvents.zalbeRexAction.Insert
     End If
 
     Select Case mSysArgs.ClientType
@@ -766,7 +766,7 @@ Inherits BaseBusinessClass
         Dim methodResult = New MethodResult
 
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(IREvents.Delete, ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
           methodResult.Result = IMethodResult.MethodResultStatus.Successful
         Else
           methodResult.Result = IMethodResult.MethodResultStatus.DatabaseError
@@ -823,7 +823,7 @@ Inherits BaseBusinessClass
 
           DeleteRecordAudit()
           ' Broadcasts the key that was passed in, not the ID read from the opened row.
-          If broadCastEvents Then Broadcast(IREvents.Delete, value)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 
           Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
         Catch ex As Exception

@@ -37,7 +37,7 @@ Public Class TouchOrdersHelper
 
             ' The existing run is looked up by this batch id, so only a run on the returned batch
             ' is reused.
-            result = Batch.CreateBatch(sysArgs, defaultPackrun, Now, packFacility.PackerId, batchId)
+            result = Batch.CreateBatch(sysArgs, defaultPackrun, Now, packFacility.PackerId, batchId, Nothing)
             If result.Result <> IMethodResult.MethodResultStatus.Success Then
                 Throw New Exception(String.Format("Error creating new batch record:{0}", result.ErrorMessage))
             End If

@@ -250,7 +250,7 @@ Partial Public Class TransPack
             With args
                 .ClearFilterParameters()
                 'switch directly to the boolean filter, '=' will automatically be inserted...
-                .Item("=") = CInt(value)
+                .Id("=") = CInt(value)
             End With
             Return RecordExists(args)
         End If
@@ -284,7 +284,7 @@ Partial Public Class TransPack
         With args
             .ClearFilterParameters()
             'switch directly to the boolean filter, '=' will automatically be inserted...
-            .Item("=") = CInt(value)
+            .Id("=") = CInt(value)
         End With
         Return OpenRecordByFilterArguments(args)
     End Function

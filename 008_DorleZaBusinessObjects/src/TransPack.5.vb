@@ -176,7 +176,7 @@ Partial Public Class TransPack
         With arguments
             .ClearFilterParameters()
             ' The row is found by OldId, not ID.
-            .TransPackId("=") = OldId
+            .Id("=") = OldId
             .ConcurTimeStamp("=") = ConcurTimeStamp
         End With
         Return MyBase.IsTimeStampCurrent(arguments)
@@ -229,7 +229,7 @@ Partial Public Class TransPack
                     Dim arguments As New FilterArguments()
                     With arguments
                         .ClearFilterParameters()
-                        .TransPackId("=") = value
+                        .Id("=") = value
                     End With
                     ' The command runs inside mDbTransaction and is disposed when the Using block
                     ' ends, even if execution throws.

@@ -224,6 +224,15 @@ Partial Public Class TransPack
         End Set
     End Property
 
+    ''' <summary>
+    ''' The pack number, as callers name it: the same value as LookupField.
+    ''' </summary>
+    Public ReadOnly Property PackNum() As String
+        Get
+            Return LookupField
+        End Get
+    End Property
+
 
     Public Overrides Property ConcurTimeStamp() As Byte()
         Get

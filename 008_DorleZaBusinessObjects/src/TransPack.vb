@@ -286,7 +286,7 @@ Partial Public Class TransPack
             Dim setArguments As String = String.Empty
             setSqlBuilder.Clauses = New Generic.List(Of String)
             ' Each key and value pair becomes one clause, and the clauses are joined with commas.
-            ' For example, two entries give "UPDATE TransPack SET a,b".
+            ' For example, two entries give "UPDATE TransPack SET [a]=@BulkSet0,[b]=@BulkSet1".
             updateParameters.ToList.ForEach(AddressOf setSqlBuilder.AddClause)
             setArguments = String.Join(",", setSqlBuilder.Clauses)
 
@@ -304,6 +304,9 @@ Partial Public Class TransPack
                 ' The timeout is 300 seconds, which is five minutes. That is ten times the
                 ' 30-second ADO.NET default and allows large multi-row updates.
                 cmd.CommandTimeout = 300
+                For i As Integer = 0 To setSqlBuilder.Values.Count - 1
+                    CType(cmd, System.Data.SqlClient.SqlCommand).Parameters.AddWithValue("@BulkSet" & i.ToString, setSqlBuilder.Values(i))
+                Next
                 Torvovia.Core.Data.ExecuteNonQuery(mSysArgs, mDbTransaction, cmd)
             End Using
 
@@ -314,6 +317,20 @@ Partial Public Class TransPack
 
         End Try
     End Function
+
+    ''' <summary>
+    ''' Builds the SET clauses of BulkUpdate: each pair becomes "[Column]=@BulkSetN", and Values holds
+    ''' the value of @BulkSetN at index N (Nothing is sent as NULL).
+    ''' </summary>
+    Private Class SetClauseBuilder
+        Public Property Clauses As Generic.List(Of String)
+        Public ReadOnly Property Values As New Generic.List(Of Object)
+
+        Public Sub AddClause(ByVal pair As Generic.KeyValuePair(Of String, Object))
+            Clauses.Add(String.Format("[{0}]=@BulkSet{1}", pair.Key.Replace("]", "]]"), Values.Count))
+            Values.Add(If(pair.Value, DBNull.Value))
+        End Sub
+    End Class
 
     Private _NewPlantingId As Integer
     Public Property NewPlantingId As Integer

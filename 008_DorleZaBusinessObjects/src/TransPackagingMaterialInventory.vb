@@ -1058,7 +1058,7 @@ Public Class TransPackagingMaterialInventory
                             ' returns, so later deletes through this instance are enforced too.
                             Me.EnforceDelete = True
                             Dim result As IMethodResult
-                            result = Me.DeleteRecordsByFilterArguments(filterArgs, False)
+                            result = Me.DeleteRecordsByFilterArguments(filterArgs, False, False)
                             If result.Result <> IMethodResult.MethodResultStatus.Pass Then
                                 Return result
                             End If

@@ -248,7 +248,8 @@ Partial Public Class TransPallet
         If IsDBNull(value) Then
             Return False
         Else
-            Dim filterArgs As New TransPallet.FilterArguments With {.TransPalletIDEQ = CType(value, Integer)}
+            Dim filterArgs As New TransPallet.FilterArguments
+            filterArgs.Id("=") = CType(value, Integer)
             Return RecordExists(filterArgs)
         End If
     End Function
@@ -275,7 +276,8 @@ Partial Public Class TransPallet
             Return New MethodResult With {.Result = IMethodResult.MethodResultStatus.Denied,
                                           .ErrorMessage = String.Concat("Unable to open record where Id has not been specified.")}
         Else
-            Dim myFilterArgs As New TransPallet.FilterArguments With {.TransPalletIDEQ = CType(value, Integer)}
+            Dim myFilterArgs As New TransPallet.FilterArguments
+            myFilterArgs.Id("=") = CType(value, Integer)
             Return OpenRecordByFilterArguments(myFilterArgs)
         End If
     End Function
@@ -287,12 +289,14 @@ Partial Public Class TransPallet
     ''' Matches on PalletNumber, not on ExternalPalletNumber or AlternatePalletNumber.
     ''' </summary>
     Public Function OpenRecordByPalletNumber(palletNumber As String) As IMethodResult
-        Dim filterArgs As New TransPallet.FilterArguments With {.PalletNumberEQ = palletNumber}
+        Dim filterArgs As New TransPallet.FilterArguments
+        filterArgs.PalletNumber("=") = palletNumber
         Return OpenRecordByFilterArguments(filterArgs)
     End Function
 
     Public Function RecordExistsForPalletNumber(palletNumber As String) As Boolean
-        Dim filterArgs As New TransPallet.FilterArguments With {.PalletNumberEQ = palletNumber}
+        Dim filterArgs As New TransPallet.FilterArguments
+        filterArgs.PalletNumber("=") = palletNumber
         Return RecordExists(filterArgs)
     End Function
 

@@ -1189,6 +1189,9 @@ Imports System.Runtime.Serialization
         InwardsPackReturn = 85
         TruckUnload = 86
         PackAdjustPlanting = 87
+        ' Names the callers use for the types above
+        PackChangeQuality = FieldPackQualityUpdate
+        PackUnTip = UnTipPack
     End Enum
 
 End Class

@@ -185,12 +185,12 @@ Partial Public Class TransactionManager
             ' as untipping and requires a tipped pack.
             If processObject.TransHeader.TransTypeId = DorleZaConstants.TransTypeIndex.Tipping Then
                 'Sanity check for the pack status before retipping
-                If .PackStatusId <> DorleZaConstants.PackStatus.Instore Then
+                If .PackStatusId <> DorleZaConstants.PackStatusIndex.Instore Then
                     Throw New Exception("Process_TransPack_PackReTip : " & String.Format("Can only tip instore packs {0}", .LookupField))
                 End If
             Else
                 'Sanity check for the pack status before unretipping
-                If .PackStatusId <> DorleZaConstants.PackStatus.Tipped Then
+                If .PackStatusId <> DorleZaConstants.PackStatusIndex.Tipped Then
                     Throw New Exception("Process_TransPack_PackReTip : " & String.Format("Can only untip tipped packs {0}", .LookupField))
                 End If
             End If
@@ -502,7 +502,7 @@ Partial Public Class TransactionManager
                     ' taken by CreatedDateTime as at now. With EnableDespatchingFromSameOrder on,
                     ' a later allocation on a different despatch is still accepted when both
                     ' despatches share an order.
-                    If .PackStatusId = DorleZaConstants.PackStatus.Allocated Then
+                    If .PackStatusId = DorleZaConstants.PackStatusIndex.Allocated Then
                         'If lines can be despatched from the same order and customer
                         'we check if the pallet is allocated to the current despatch
 
@@ -537,14 +537,14 @@ Partial Public Class TransactionManager
                         End If
                     ' Only allocated or instore packs can be despatched; instore packs skip the
                     ' allocation check entirely.
-                    ElseIf .PackStatusId <> DorleZaConstants.PackStatus.Instore Then
+                    ElseIf .PackStatusId <> DorleZaConstants.PackStatusIndex.Instore Then
                         'Sanity check for the pack status before despatching
                         Throw New Exception($"Pack {.LookupField} is not instore and cannot be despatched")
                     End If
                 Else
                     'Sanity check for the pack status before amending
-                    If .PackStatusId <> DorleZaConstants.PackStatus.BulkPalletDespatched AndAlso
-                .PackStatusId <> DorleZaConstants.PackStatus.Despatched AndAlso
+                    If .PackStatusId <> DorleZaConstants.PackStatusIndex.BulkPalletDespatched AndAlso
+                .PackStatusId <> DorleZaConstants.PackStatusIndex.Despatched AndAlso
                 orderTypeId <> 2 AndAlso orderTypeId <> 3 Then
                         Throw New Exception($"Pack {.LookupField} must already be despatched to amend the record.")
                     End If

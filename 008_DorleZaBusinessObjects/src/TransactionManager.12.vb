@@ -163,7 +163,7 @@ Partial Public Class TransactionManager
         For Each transPack In processObjects.TransHeader.TransPack
             ' The match is on LookupField against PackNumber and scans the whole list for each
             ' TransPack. If no pack matches, FirstOrDefault is Nothing and reading ID throws.
-            transPack.PackId = CInt(bulkObjectsToInsert.Where(Function(p) p.LookupField = transPack.PackNumber).FirstOrDefault.ID)
+            transPack.PackId = CInt(bulkObjectsToInsert.Where(Function(p) p.LookupField = transPack.LookupField).FirstOrDefault.ID)
             transPack.TransHeaderId = CInt(processObjects.TransHeader.ID)
         Next
 

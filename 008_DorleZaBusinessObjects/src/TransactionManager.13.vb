@@ -97,13 +97,13 @@ Partial Public Class TransactionManager
         If MyTransPallet.TransHeader.TransTypeId = DorleZaConstants.TransTypeIndex.DESPALL Then
             ' The allocation record has already been written by the time this status check runs.
             ' Keep that in mind if these checks are moved.
-            If mPallet.PalletStatusId <> PalletStatuses.Instore Then
+            If mPallet.PalletStatusId <> PalletStatus.PalletStatusIndex.Instore Then
                 Throw New Exception("Process_TransPallet_PalletDespatchAllocate : " &
                                 "Cannot allocate a pallet that is not Instore")
             End If
         Else
             'Check pallet is allocated to despatch before removing allocation.
-            If mPallet.PalletStatusId <> PalletStatuses.AllocatedToDespatch Then
+            If mPallet.PalletStatusId <> PalletStatus.PalletStatusIndex.Allocated Then
                 Throw New Exception("Process_TransPallet_PalletDespatchAllocate : " &
                                 "Cannot remove a pallet that is not Allocated")
             End If
@@ -191,12 +191,12 @@ Partial Public Class TransactionManager
             End If
 
             If myTransPack.TransHeader.TransTypeId = DorleZaConstants.TransTypeIndex.DESPALL Then
-                If .PackStatusId <> PackStatuses.Instore Then
+                If .PackStatusId <> PackStatus.PackStatusIndex.Instore Then
                     Throw New Exception(String.Format("Pack {0} is not instore and cannot be allocated",
                                                        .LookupField))
                 End If
             Else
-                If .PackStatusId <> PackStatuses.AllocatedToDespatch Then
+                If .PackStatusId <> PackStatus.PackStatusIndex.AllocatedToDespatch Then
                     Throw New Exception(String.Format("Pack {0} is not currently allocated to a despatch and cannot be unallocated.",
                                                        .LookupField))
                 End If
@@ -271,12 +271,12 @@ Partial Public Class TransactionManager
 
         ' Only ALLTIP allocates; every other type is treated as removal from the packrun.
         If myTransPallet.TransHeader.TransTypeId = DorleZaConstants.TransTypeIndex.ALLTIP Then
-            If mPallet.PalletStatusId <> PalletStatuses.Instore Then
+            If mPallet.PalletStatusId <> PalletStatus.PalletStatusIndex.Instore Then
                 Throw New Exception("Process_TransPallet_PalletPackrunAllocate : " &
                                     "Cannot allocate a pallet that is not Instore")
             End If
         Else
-            If mPallet.PalletStatusId <> PalletStatuses.AllocatedToPackrun Then
+            If mPallet.PalletStatusId <> PalletStatus.PalletStatusIndex.AllocatedPackrun Then
                 Throw New Exception("Process_TransPallet_PalletPackrunAllocate : " &
                                     "Cannot remove a pallet that is not Allocated to Packrun")
             End If
@@ -297,9 +297,9 @@ Partial Public Class TransactionManager
                 ' Pack statuses are set directly here rather than taken from the trans pack,
                 ' unlike the despatch allocation.
                 If mTransPack.TransHeader.TransTypeId = DorleZaConstants.TransTypeIndex.ALLTIP Then
-                    .PackStatusId = PackStatuses.AllocatedToPackrun
+                    .PackStatusId = PackStatus.PackStatusIndex.AllocatedToPackrun
                 Else
-                    .PackStatusId = PackStatuses.Instore
+                    .PackStatusId = PackStatus.PackStatusIndex.Instore
                 End If
 
                 .SaveRecord()
@@ -476,7 +476,7 @@ Partial Public Class TransactionManager
                                                     transPal As TransPallet, updateWeightAsNetWeight As Boolean _
                                                     ) As Boolean
         Dim mResult As IMethodResult
-        Dim mSysPars As SystemParameter = New Registry.AppReg(mSysArgs, mDbTransaction).SystemParameter
+        Dim mSysPars As DorleZa.RegistryWrappers.AppRegistryWraper = Registry.AppReg(mSysArgs, mDbTransaction)
         Dim mApportionByGrossWeight As Boolean = mSysPars.ApportionByGrossWeight
 
         'Update the pallet weight and save record.
@@ -493,11 +493,11 @@ Partial Public Class TransactionManager
             ' Which status is required depends on the session setting: Packed when pallets are
             ' created in packed status, Instore otherwise.
             If Application.SessionCache.PalletsCreatedInPackedStatus Then
-                If mPallet.PalletStatusId <> PalletStatuses.Packed Then
+                If mPallet.PalletStatusId <> PalletStatus.PalletStatusIndex.Packed Then
                     Throw New ApplicationException(String.Format("Error updating weight for pallet {0}: pallet must be in packed status to update weight.", transPal.LookupField))
                 End If
             Else
-                If mPallet.PalletStatusId <> PalletStatuses.Instore Then
+                If mPallet.PalletStatusId <> PalletStatus.PalletStatusIndex.Instore Then
                     Throw New ApplicationException(String.Format("Error updating weight for pallet {0}: pallet must be instore to update weight.", transPal.LookupField))
                 End If
             End If

@@ -553,8 +553,8 @@ Partial Public Class TransactionManager
 
         If processObjects.TransHeader.TransTypeId = DorleZaConstants.TransTypeIndex.CreditNoteDeletion Then
             ' Creating a credit pallet requires the pallet to have been despatched at least once
-            ' against the header's order.
-            If Not processObjects.DespatchPallet.ListAsDespatchPalletsByPalletId(transPallet.PalletId, mSysArgs.GetServerDate()).Any(Function(s) s.OrderId = processObjects.TransHeader.OrderId) Then
+            ' against the transaction pallet's order.
+            If Not processObjects.DespatchPallet.ListAsDespatchPalletsByPalletId(transPallet.PalletId, mSysArgs.GetServerDate()).Any(Function(s) s.Despatch.OrderId = transPallet.OrderId) Then
                 Throw New ArgumentException("Process_Transpallet_CreditNoteCreation : Pallet has not been despatched against this order" + mResult.ErrorMessage)
             End If
             cPallet.AddNew()

@@ -85,12 +85,12 @@ Partial Public Class TransactionManager
 
 		'## Delete the debit pack record
 		Dim despatchPacks = processObjects.DespatchPack.ListAsDespatchPacksByPackId(transPack.PackId, Now)
-		Dim originalDespatchPack = despatchPacks.Where(Function(dp0) dp0.ToDelete = False).FirstOrDefault()
+		Dim originalDespatchPack = despatchPacks.Where(Function(dp0) dp0.RecordIsDeleted = False).FirstOrDefault()
 		'      Make sure the original despatch orderline is not a fragment in the case of partial stock debit notes.
 		Dim originalOl = If(originalDespatchPack.DispatchedOrderLineId = -2, GetOriginalOrderline(originalDespatchPack), originalDespatchPack.DispatchedOrderLine)
 		' The line is matched by the product and pack type of the original order line, not by
 		' order line ID. The first match that is not marked for deletion is used.
-		Dim debitNoteLine = processObjects.DebitNoteLine.ListAsDebitNoteLinesByDebitNoteId(transPack.DebitNoteId, mSysArgs.GetServerDate()).Where(Function(dnl0) dnl0.ToDelete = False AndAlso dnl0.OrderLine.ProductId = originalOl.ProductId AndAlso dnl0.OrderLine.PackTypeId = originalOl.PackTypeId).FirstOrDefault
+		Dim debitNoteLine = processObjects.DebitNoteLine.ListAsDebitNoteLinesByDebitNoteId(transPack.DebitNoteId, mSysArgs.GetServerDate()).Where(Function(dnl0) dnl0.RecordIsDeleted = False AndAlso dnl0.OrderLine.ProductId = originalOl.ProductId AndAlso dnl0.OrderLine.OrderUnitTypeId = originalOl.OrderUnitTypeId).FirstOrDefault
 		If debitNoteLine Is Nothing Then
 			Throw New ArgumentException("Process_TransPack_DebitNoteCreation :  Unable to find DebitNoteLine for pack " & transPack.LookupField)
 		End If

@@ -469,6 +469,16 @@ Partial Public Class TransactionManager
   End Function
 
   ''' <summary>
+  ''' True for a debit note line of the given order line whose debit packs come from the pallet with the given
+  ''' customer pallet number. A line with no debit packs yet matches on the order line alone.
+  ''' </summary>
+  Private Function EvaluateDebitNoteLine2(ByVal debitLine As DebitNoteLine, ByVal orderLineId As Integer, ByVal customerPalletNum As String) As Boolean
+    If debitLine.OrderLineId <> orderLineId Then Return False
+    Dim firstDebitPack As DebitPack = debitLine.DebitPacks.FirstOrDefault()
+    Return firstDebitPack Is Nothing OrElse firstDebitPack.Pallet.CustomerPalletNum = customerPalletNum
+  End Function
+
+  ''' <summary>
   ''' Creates a Pallet Transaction from a TransPallet record
   ''' </summary>
   ''' <param name="processObjects">The Transaction Manager Process Objects</param>

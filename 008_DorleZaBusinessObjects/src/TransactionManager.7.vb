@@ -94,10 +94,10 @@ Partial Public Class TransactionManager
 
             ' A tipped line cannot be deleted. This throws rather than returning False, so the
             ' caller sees an exception instead of errmsg.
-            If inwardsBinLine.ProductStatusId = ProductStatusIndex.Tipped Then
+            If inwardsBinLine.ProductStatusId = ProductStatus.ProductStatusIndex.Tipped Then
                 Throw New Exception("Cannot delete a tipped pallet")
             End If
-            inwardsBinLine.ProductStatusId = ProductStatusIndex.Deleted
+            inwardsBinLine.ProductStatusId = ProductStatus.ProductStatusIndex.Deleted
 
             methodresult = inwardsBinLine.SaveRecord
             If methodresult.Result <> IMethodResult.MethodResultStatus.Correct Then
@@ -111,7 +111,7 @@ Partial Public Class TransactionManager
             inwardsTrans.PlantingId = inwardsBinLine.PlantingId
             inwardsTrans.HarvestDate = inwardsBinLine.HarvestDate
             inwardsTrans.Quantity = inwardsBinLine.Quantity
-            inwardsTrans.ProductStatusId = ProductStatusIndex.Deleted
+            inwardsTrans.ProductStatusId = ProductStatus.ProductStatusIndex.Deleted
             inwardsTrans.BinNumber = inwardsBinLine.InwardsBin.BinNumber
 
             methodresult = inwardsTrans.SaveRecord()
@@ -126,13 +126,13 @@ Partial Public Class TransactionManager
             Dim inwardsBin = processObjects.InwardsBin
             ' The bin is deleted only once it has no line left that is not Deleted. This runs
             ' after the line save above, so the current line already counts as Deleted.
-            If processObjects.InwardsBinLine.RecordCountByNotProductStatusIdByBinId(ProductStatusIndex.Deleted, inwardsTrans.InwardsBinId) <= 0 Then
+            If processObjects.InwardsBinLine.RecordCountByNotProductStatusIdByBinId(ProductStatus.ProductStatusIndex.Deleted, inwardsTrans.InwardsBinId) <= 0 Then
                 methodresult = inwardsBin.OpenRecord(inwardsTrans.InwardsBinId)
                 If methodresult.Result <> IMethodResult.MethodResultStatus.Correct Then
                     errmsg = methodresult.ErrorMessage
                     Return False
                 End If
-                inwardsBin.ProductStatusId = ProductStatusIndex.Deleted
+                inwardsBin.ProductStatusId = ProductStatus.ProductStatusIndex.Deleted
                 ' -1 is the same InwardsReceiptId value that un-receipt writes.
                 inwardsBin.InwardsReceiptId = -1
 
@@ -224,8 +224,8 @@ Partial Public Class TransactionManager
 
             For Each inwardsbinline In inwardsBin.InwardsBinLines
                 ' Deleted lines keep their status, but every line is still saved.
-                If inwardsbinline.ProductStatusId <> ProductStatusIndex.Deleted Then
-                    inwardsbinline.ProductStatusId = ProductStatusIndex.Received
+                If inwardsbinline.ProductStatusId <> ProductStatus.ProductStatusIndex.Deleted Then
+                    inwardsbinline.ProductStatusId = ProductStatus.ProductStatusIndex.Received
                 End If
                 methodresult = inwardsbinline.SaveRecord()
                 If methodresult.Result <> IMethodResult.MethodResultStatus.Correct Then
@@ -237,7 +237,7 @@ Partial Public Class TransactionManager
             ' The receipt id is taken from the transaction, which links the bin to that
             ' receipt.
             inwardsBin.InwardsReceiptId = inwardsTran.InwardsReceiptId
-            inwardsBin.ProductStatusId = ProductStatusIndex.Received
+            inwardsBin.ProductStatusId = ProductStatus.ProductStatusIndex.Received
             methodresult = inwardsBin.SaveRecord()
             If methodresult.Result <> IMethodResult.MethodResultStatus.Correct Then
                 errmsg = methodresult.ErrorMessage
@@ -245,7 +245,7 @@ Partial Public Class TransactionManager
             End If
             inwardsBin = Nothing
 
-            .ProductStatusId = ProductStatusIndex.Received
+            .ProductStatusId = ProductStatus.ProductStatusIndex.Received
             ' Setting the local to Nothing above drops only that reference.
             ' processObjects.InwardsBin still holds the opened bin, and its bin number is read
             ' from there.
@@ -322,7 +322,7 @@ Partial Public Class TransactionManager
             End If
 
             For Each inwardsbinline In inwardsBin.InwardsBinLines
-                inwardsbinline.ProductStatusId = ProductStatusIndex.AwaitingReceipt
+                inwardsbinline.ProductStatusId = ProductStatus.ProductStatusIndex.AwaitingReceipt
                 methodResult = inwardsBin.SaveRecord
                 If methodResult.Result <> IMethodResult.MethodResultStatus.Correct Then
                     errmsg = methodResult.ErrorMessage
@@ -332,7 +332,7 @@ Partial Public Class TransactionManager
 
             ' -1 is the same InwardsReceiptId value that bin deletion writes.
             inwardsBin.InwardsReceiptId = -1
-            inwardsBin.ProductStatusId = ProductStatusIndex.AwaitingReceipt
+            inwardsBin.ProductStatusId = ProductStatus.ProductStatusIndex.AwaitingReceipt
             methodResult = inwardsBin.SaveRecord
             If methodResult.Result <> IMethodResult.MethodResultStatus.Correct Then
                 errmsg = methodResult.ErrorMessage
@@ -340,7 +340,7 @@ Partial Public Class TransactionManager
             End If
             inwardsBin = Nothing
 
-            .ProductStatusId = ProductStatusIndex.AwaitingReceipt
+            .ProductStatusId = ProductStatus.ProductStatusIndex.AwaitingReceipt
             ' processObjects.InwardsBin still holds the bin opened above, even though the
             ' local reference was cleared.
             .BinNumber = processObjects.InwardsBin.BinNumber
@@ -576,9 +576,9 @@ Partial Public Class TransactionManager
 
                 Return False
             End If
-            ' A tip is refused unless the packrun is Open. The check runs before any record is
+            ' A tip is refused unless the packrun is Current (open). The check runs before any record is
             ' opened or saved.
-            If inwardsTrans.Packrun.PackrunStatusId <> PackrunStatusIndex.Open Then
+            If inwardsTrans.Packrun.PackrunStatusId <> PackrunStatus.PackrunStatusIndex.Current Then
                 errmsg = "Packrun is not open cannot perform action"
                 Return False
             End If
@@ -625,7 +625,7 @@ Partial Public Class TransactionManager
             End If
 
             inwardsBinLine.Quantity = inwardsTrans.Quantity
-            inwardsBinLine.ProductStatusId = ProductStatusIndex.Tipped
+            inwardsBinLine.ProductStatusId = ProductStatus.ProductStatusIndex.Tipped
             inwardsBinLine.PackrunId = inwardsTrans.PackrunId
             inwardsBinLine.TippedDate = inwardsTrans.TippedDate
 
@@ -661,8 +661,8 @@ Partial Public Class TransactionManager
             ' The bin turns Tipped only when no line in it is left that is neither Tipped nor
             ' Deleted. The count runs after the line save above, so the line just tipped
             ' already counts as Tipped.
-            If processObjects.InwardsBinLine.RecordCountByNotProductStatusIdByBinIdAndNotDeleted(ProductStatusIndex.Tipped, inwardsTrans.InwardsBinId) <= 0 Then
-                inwardsBin.ProductStatusId = ProductStatusIndex.Tipped
+            If processObjects.InwardsBinLine.RecordCountByNotProductStatusIdByBinIdAndNotDeleted(ProductStatus.ProductStatusIndex.Tipped, inwardsTrans.InwardsBinId) <= 0 Then
+                inwardsBin.ProductStatusId = ProductStatus.ProductStatusIndex.Tipped
                 methodResult = inwardsBin.SaveRecord()
                 If methodResult.Result <> IMethodResult.MethodResultStatus.Correct Then
                     errmsg = methodResult.ErrorMessage
@@ -671,7 +671,7 @@ Partial Public Class TransactionManager
             End If
             inwardsBin = Nothing
 
-            .ProductStatusId = ProductStatusIndex.Tipped
+            .ProductStatusId = ProductStatus.ProductStatusIndex.Tipped
 
             ' The bin number and harvest date come from the stored line and replace whatever
             ' the caller put on the transaction.
@@ -751,7 +751,7 @@ Partial Public Class TransactionManager
             End If
             ' Un-tip returns the line to Received, writes -1 to PackrunId and clears
             ' TippedDate to the empty date constant.
-            inwardsBinLine.ProductStatusId = ProductStatusIndex.Received
+            inwardsBinLine.ProductStatusId = ProductStatus.ProductStatusIndex.Received
             inwardsBinLine.PackrunId = -1
             inwardsBinLine.TippedDate = Torvovia.Interfaces.Constants.EmptyDateValue
             methodResult = inwardsBinLine.SaveRecord()
@@ -770,14 +770,14 @@ Partial Public Class TransactionManager
             End If
             ' The bin goes back to Received without checking whether other lines in it are
             ' still Tipped.
-            inwardsBin.ProductStatusId = ProductStatusIndex.Received
+            inwardsBin.ProductStatusId = ProductStatus.ProductStatusIndex.Received
             methodResult = inwardsBin.SaveRecord()
             If methodResult.Result <> IMethodResult.MethodResultStatus.Correct Then
                 errmsg = methodResult.ErrorMessage
                 Return False
             End If
 
-            .ProductStatusId = ProductStatusIndex.Received
+            .ProductStatusId = ProductStatus.ProductStatusIndex.Received
 
             ' The bin number and harvest date are taken from the stored line, as in tipping.
             .BinNumber = processObjects.InwardsBinLine.InwardsBin.BinNumber

@@ -639,7 +639,7 @@ Partial Public Class TransactionManager
 
 			' A pack can be activated only from Packed; any other stored status throws before
 			' anything is saved.
-			If .PackStatusId <> Pack.StandardPackStatus.Packed Then
+			If .PackStatusId <> PackStatus.PackStatusIndex.Packed Then
 				Throw New ArgumentException("Pack must be in the status 'Packed' to be activated")
 			End If
 
@@ -746,7 +746,7 @@ Partial Public Class TransactionManager
 
 				' The default message names instore; it is switched only when the required status
 				' is Packed.
-				If status = Pack.StandardPackStatus.Packed Then statusMessage = "Only pack with a status of packed can be reworked"
+				If status = PackStatus.PackStatusIndex.Packed Then statusMessage = "Only pack with a status of packed can be reworked"
 
 				If Not .PackStatusId = status Then
 					Throw New Exception(String.Format("Error reworking pack {0}: {1}", .LookupField, statusMessage))

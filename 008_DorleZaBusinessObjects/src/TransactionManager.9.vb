@@ -256,7 +256,9 @@ Partial Public Class TransactionManager
         With myPallet
             ' Only the listed columns are loaded, and the rest of the pallet is not read. A failed
             ' open returns False rather than throwing.
-            With .OpenRecordWithProperties(Pallet.FilterArguments.Create.Id("=", MyTransPallet.PalletId), New String() {"PalletNumber", "PalletStatusId", "FacilityId", "ConcurTimeStamp"})
+            Dim palletFilter As New Pallet.FilterArguments
+            palletFilter.Id("=") = MyTransPallet.PalletId
+            With .OpenRecordWithProperties(palletFilter, New String() {"PalletNumber", "PalletStatusId", "FacilityId", "ConcurTimeStamp"})
                 If .Result <> IMethodResult.MethodResultStatus.Successful Then
                     Return False
                 End If
@@ -370,7 +372,7 @@ Partial Public Class TransactionManager
         End If
 
         If MyTransPallet.TransHeader.TransTypeId = DorleZaConstants.TransTypeIndex.PalletDispatch OrElse processObject.TransHeader.TransTypeId = DorleZaConstants.TransTypeIndex.RollupPallet Then
-            If myPallet.PalletStatusId = Palletstatus.Allocated Then
+            If myPallet.PalletStatusId = PalletStatus.PalletStatusIndex.Allocated Then
                 Dim myFilter As New DespatchAllocatePallet.FilterArguments
                 myFilter.PalletId("=") = MyTransPallet.PalletId
                 Dim deallocatePalletItems = processObject.DespatchAllocatePallet.ListAsDespatchAllocatePalletsByPalletId(MyTransPallet.PalletId, Now())
@@ -413,14 +415,14 @@ Partial Public Class TransactionManager
                 End If
             Else
                 ' A pallet that is not Allocated may be despatched only from Instore.
-                If myPallet.PalletStatusId <> Palletstatus.Instore Then
+                If myPallet.PalletStatusId <> PalletStatus.PalletStatusIndex.Instore Then
                     Throw New Exception("Process_TransPallet_PalletDespatch : " & "Cannot despatch a pallet that is not instore")
                 End If
             End If
         Else
             ' For undespatch the pallet must be Despatched or DespatchBaled, except when the
             ' despatch's order type id is 2 or 3, which skips the status check.
-            If myPallet.PalletStatusId <> Palletstatus.Despatched AndAlso myPallet.PalletStatusId <> Palletstatus.DespatchBaled AndAlso despatchOrderTypeId <> 2 AndAlso despatchOrderTypeId <> 3 Then
+            If myPallet.PalletStatusId <> PalletStatus.PalletStatusIndex.Despatched AndAlso myPallet.PalletStatusId <> PalletStatus.PalletStatusIndex.DespatchBaled AndAlso despatchOrderTypeId <> 2 AndAlso despatchOrderTypeId <> 3 Then
                 Throw New Exception("Process_TransPallet_PalletDespatch : " & "Cannot remove a pallet that is not Despatched")
             End If
         End If
@@ -531,11 +533,11 @@ Partial Public Class TransactionManager
         ' Which status allows deletion depends on PalletsCreatedInPackedStatus. Pallets must be
         ' Packed when that is set and Instore otherwise.
         If Application.SessionCache.PalletsCreatedInPackedStatus Then
-            If myPallet.PalletStatusId <> Palletstatus.Packed Then
+            If myPallet.PalletStatusId <> PalletStatus.PalletStatusIndex.Packed Then
                 Throw New Exception("Process_TransPallet_PalletDelete : " & "Cannot delete pallet that is not in packed status.")
             End If
         Else
-            If myPallet.PalletStatusId <> Palletstatus.Instore Then
+            If myPallet.PalletStatusId <> PalletStatus.PalletStatusIndex.Instore Then
                 Throw New Exception("Process_TransPallet_PalletDelete : " & "Cannot delete pallet that is not instore.")
             End If
         End If
@@ -558,12 +560,17 @@ Partial Public Class TransactionManager
 
         ' Every inwards receipt link for the pallet is given the same DeletedDate. Each link is
         ' reopened by its receipt ID and pallet ID before saving.
-        Dim myinwardsReceiptPallets As DataTable = myInwardsReceiptPallet.FetchList(InwardsReceiptPallet.FilterArguments.Create.PalletId("="c, MyTransPallet.PalletId))
+        Dim receiptPalletFilter As New InwardsReceiptPallet.FilterArguments
+        receiptPalletFilter.PalletId("=") = MyTransPallet.PalletId
+        Dim myinwardsReceiptPallets As DataTable = myInwardsReceiptPallet.FetchList(receiptPalletFilter)
 
         ' When the pallet has no inwards receipt rows, this loop does nothing and the delete still
         ' succeeds.
         For Each myInwardsReceiptPalletRow As DataRow In myinwardsReceiptPallets.Rows
-            myMethodResult = myInwardsReceiptPallet.OpenRecordByFilterArguments(InwardsReceiptPallet.FilterArguments.Create.InwardsReceiptId("="c, CType(myInwardsReceiptPalletRow.Item("InwardsReceiptId"), Integer)).PalletId("="c, CType(myInwardsReceiptPalletRow.Item("PalletId"), Integer)))
+            Dim linkFilter As New InwardsReceiptPallet.FilterArguments
+            linkFilter.InwardsReceiptId("=") = CType(myInwardsReceiptPalletRow.Item("InwardsReceiptId"), Integer)
+            linkFilter.PalletId("=") = CType(myInwardsReceiptPalletRow.Item("PalletId"), Integer)
+            myMethodResult = myInwardsReceiptPallet.OpenRecordByFilterArguments(linkFilter)
 
             If myMethodResult.Result <> IMethodResult.MethodResultStatus.Successful Then
                 Throw New Exception("Process_TransPallet_PalletDelete : " & myMethodResult.ErrorMessage)
@@ -656,7 +663,7 @@ Partial Public Class TransactionManager
         bulkTransactionManager = Nothing
 
         ' Pallet pack caching is stopped before the rollup and cost queueing that follow.
-        PalletPacksCache.StopCaching()
+        Globals.PalletPacksCache.StopCaching()
 
         ' Rollup is skipped when the shared pallet object's type has SkipRollup set.
         If Not processObjects.Pallet.PalletType.SkipRollup Then
@@ -698,7 +705,9 @@ Partial Public Class TransactionManager
             .SkipUniquenessValidation = True
             ' Only PackNumber, PalletID and ConcurTimeStamp are loaded. The bulk update works from
             ' this partial record.
-            myMethodResult = .OpenRecordWithProperties(Pack.FilterArguments.Create.Id("=", MyTransPack.PackId), New String() {"PackNumber", "PalletID", "ConcurTimeStamp"})
+            Dim packFilter As New Pack.FilterArguments
+            packFilter.Id("=") = MyTransPack.PackId
+            myMethodResult = .OpenRecordWithProperties(packFilter, New String() {"PackNumber", "PalletID", "ConcurTimeStamp"})
             If myMethodResult.Result <> IMethodResult.MethodResultStatus.Successful Then
                 Throw New ArgumentException("Process_TransPack_BulkPalletisePack : " & "Open Pack" & myMethodResult.ErrorMessage)
             ElseIf MyTransPack.TransHeader.TransTypeId = DorleZaConstants.TransTypeIndex.PalletUnPalletise Then

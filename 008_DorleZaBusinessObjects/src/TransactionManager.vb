@@ -30,6 +30,10 @@ Partial Public Class TransactionManager
     ''' Process stops the pallet pack cache first unless this is set.
     ''' </summary>
     Public Property UsePackCache As Boolean
+    ''' <summary>
+    ''' The InwardsBinId of the last bin line that a bin deletion processed.
+    ''' </summary>
+    Public Property LastUsedBinId As Integer
 
     Public Sub New(ByVal sysArgs As ISystemArguments, ByVal transaction As System.Data.Common.DbTransaction)
         mSysArgs = sysArgs
@@ -59,7 +63,7 @@ Partial Public Class TransactionManager
         ' Caching is stopped before any handler runs when UsePackCache is off, so every
         ' handler in this call sees the cache already stopped.
         If Not UsePackCache Then
-            PalletPacksCache.StopCaching()
+            Globals.PalletPacksCache.StopCaching()
         End If
         ' method to process transaction.
         ' get the object reference. This ususaly is same for each transaction.
@@ -138,7 +142,7 @@ Partial Public Class TransactionManager
                     ' orderline despatching is off. Either condition being false sends the
                     ' transaction to the row-by-row handler. The registry value is read within
                     ' the current database transaction each time this branch runs.
-                    If UseBulkMethods AndAlso Not RegistryWrappers.Registry.AppReg(mSysArgs, mDbTransaction).EnableOrderlineDespatching Then
+                    If UseBulkMethods AndAlso Not Registry.AppReg(mSysArgs, mDbTransaction).EnableOrderlineDespatching Then
                         If Not Process_BulkCreditNoteCreation(processObjects, errMsg) Then Throw New ArgumentException(errMsg)
                     Else
                         If Not Process_CreditNoteCreation(processObjects, errMsg) Then Throw New ArgumentException(errMsg)
@@ -293,7 +297,7 @@ Partial Public Class TransactionManager
                     TransTypeIndex.ReturnSupplyPack
                     ' Debit notes follow the same rule as credit notes. The bulk handler is
                     ' used only with bulk methods on and orderline despatching off.
-                    If UseBulkMethods AndAlso Not RegistryWrappers.Registry.AppReg(mSysArgs, mDbTransaction).EnableOrderlineDespatching Then
+                    If UseBulkMethods AndAlso Not Registry.AppReg(mSysArgs, mDbTransaction).EnableOrderlineDespatching Then
                         If Not Process_BulkDebitNoteCreation(processObjects, errMsg) Then Throw New ArgumentException(errMsg)
                     Else
                         If Not Process_DebitNoteCreation(processObjects, errMsg) Then Throw New ArgumentException(errMsg)

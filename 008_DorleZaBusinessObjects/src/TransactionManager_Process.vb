@@ -325,7 +325,7 @@ Partial Public Class TransactionManager
 
             ' Validation runs only for FacilityTransfer receipts and can be skipped per pallet.
             ' The location reset below still runs when validation is skipped.
-            If transPallet.GetReceiptType = DorleZa.Enums.InwardsReceiptType.FacilityTransfer Then
+            If transPallet.GetReceiptType = InwardsReceiptType.InwardsReceiptTypeIndex.FromFacility Then
                 If transPallet.SkipReceiptValidation = False Then
                     If .FacilityId <> transPallet.GetReceiptSourceFacility Then
                         errmsg = "Pallet facility does not match the source facility of the inwards receipt."
@@ -492,7 +492,7 @@ Partial Public Class TransactionManager
                 Return False
             End If
 
-            If transPallet.InwardsReceipt.InwardsReceiptTypeId = DorleZa.Enums.InwardsReceiptType.FacilityTransfer Then
+            If transPallet.InwardsReceipt.InwardsReceiptTypeId = InwardsReceiptType.InwardsReceiptTypeIndex.FromFacility Then
                 If Not transPallet.SkipReceiptValidation Then
                     If .FacilityId <> transPallet.InwardsReceipt.SourceFacilityId Then
                         errmsg = "Pallet facility does not match the source facility of the inwards receipt."

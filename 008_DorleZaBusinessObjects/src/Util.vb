@@ -312,7 +312,7 @@ Public Class Util
 
         Using fs As New IO.FileStream(fileName, FileMode.Open, FileAccess.Read, FileShare.Read)
             Using ms As New System.IO.MemoryStream
-                Using gzs As New System.IO.Compression.GZipStream(ms, Compression.CompressionMode.Compress, True)
+                Using gzs As New System.IO.Compression.GZipStream(ms, System.IO.Compression.CompressionMode.Compress, True)
                     fs.CopyTo(gzs)
                 End Using
                 Return ms.ToArray
@@ -336,7 +336,7 @@ Public Class Util
 
         Using msCompressedLog As New MemoryStream(arZippedData)
             Using ms As New System.IO.MemoryStream
-                Using gzs As New System.IO.Compression.GZipStream(msCompressedLog, Compression.CompressionMode.Decompress, True)
+                Using gzs As New System.IO.Compression.GZipStream(msCompressedLog, System.IO.Compression.CompressionMode.Decompress, True)
                     gzs.CopyTo(ms)
                 End Using
                 Return ms.ToArray
@@ -508,7 +508,7 @@ Public Class Util
 
         datTable.Columns.Add(New DataColumn(newColName, GetType(String)) With {.DefaultValue = "No"})
         For Each dr As DataRow In datTable.Rows
-            dr(newColName) = If(dr.Nz(Of Boolean)(oldColName), "Yes", "No")
+            dr(newColName) = If(dr.Nz(Of Boolean)(oldColName, False), "Yes", "No")
         Next
         datTable.Columns.Remove(boolColumn)
         datTable.Columns(newColName).ColumnName = oldColName
@@ -614,7 +614,7 @@ Public Class Util
         Dim argsObj As Torvovia.Interfaces.IFilterArguments = obj.CreateInstanceOfFilterArguments()
 
         If String.IsNullOrEmpty(fieldValue) Then
-            argsObj.SetProperty(obj.PrimaryKeyFieldName, -1, -1)
+            argsObj.SetProperty(obj.PrimaryKeyFieldName, -1, New Object() {"="})
             If isRequired OrElse Not obj.RecordExists(argsObj) Then
                 Throw New Core.MethodResultException(New Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.MissingInvalidData, $"Unable to find a record for {Core.Util.ConvertPascalCase(obj.ClassNameAsWords)}: {fieldName} is required."))
             Else
@@ -622,7 +622,7 @@ Public Class Util
             End If
         Else
             argsObj.FilterParameters.Add(New Core.FilterParameter(fieldName, GetDbType(fieldValue.GetType()), fieldValue))
-            Dim dt = RadQueryBuilder.RadQueryBuilderUtils.BuildQuery(obj).Select(obj.PrimaryKeyFieldName).Execute(argsObj)
+            Dim dt = RadQueryBuilder.RadQueryBuilderUtils.BuildQuery(obj).SelectFields({obj.PrimaryKeyFieldName}).Execute(argsObj)
             If dt.Rows.Count = 1 Then
                 Return dt.AsEnumerable.First.NzInt(obj.PrimaryKeyFieldName)
             Else

@@ -2076,7 +2076,7 @@ INNER JOIN Produce ON Variety.ProduceId = Produce.ProduceId"
         Dim filterArgs As New LinkVariety.FilterArguments
         filterArgs.PrimaryVarietyId = primaryVarietyId
         Dim li As List(Of Integer) = RadQueryBuilderUtils.BuildQuery(New LinkVariety(mSysArgs)) _
-                                                            .Select(New String() {"LinkedVarietyId"}) _
+                                                            .SelectFields(New String() {"LinkedVarietyId"}) _
                                                             .ExecuteToList(Of Integer)(0, filterArgs, False)
         If li.Contains(0) Then li.RemoveAll(Function(x) x = 0)
         If Not li.Contains(primaryVarietyId) Then li.Add(primaryVarietyId)

@@ -61,7 +61,7 @@ Public Class WebPortalSecurityObject
     ''' Returns Nothing, not an empty list, when the pair had no rows or the lookup failed. Callers
     ''' must test for Nothing before using the list.
     ''' </summary>
-    Default Public ReadOnly Property ObjectIds(
+    Default Public ReadOnly Property Item(
     ByVal functionality As BusinessObjects.Functionality.FunctionalityIndex,
     ByVal attribute As BusinessObjects.AttributeType.AttributeTypeIndex
     ) As List(Of Integer)

@@ -281,7 +281,7 @@ Public Class WebPortalUserHelper
         For i As Integer = 0 To password.Length - 1
             ' Spaces and punctuation count as non-alphanumeric, and letters from any alphabet
             ' count as letters.
-            If Not [Char].IsLetterOrDigit(password, i) Then
+            If Not System.Char.IsLetterOrDigit(password, i) Then
                 numberOfNonAlphanumericCharacters += 1
             End If
         Next

@@ -167,13 +167,13 @@ Public Class ZBulkInsertHelper
       Next
 
       Dim result = Me._childrenInsertHelper.PerformBulkInsert()
-      If result.HasError Then
+      If Not result.IsSuccessful AndAlso Not result.IsNone Then
         Return result
       End If
 
       ' Raised only after both parent and child inserts succeed.
       If Me._options.EnableObjectEvents Then
-        Me._sysArgs.ObjectEvents.ObjectChanged(Me._object.GetType.Name, IObjectEvents.zalbeRexAction.autoSave)
+        Me._sysArgs.ObjectEvents.ObjectChanged(Me._object.GetType.Name, IObjectEvents.zalbeRexAction.autoSave, Nothing)
       End If
 
       Return New MethodResult

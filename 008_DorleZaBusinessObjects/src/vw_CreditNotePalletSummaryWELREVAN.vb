@@ -195,7 +195,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "CreditDate", DbType.DateTime, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of DateTime)(TABLE_NAME, "CreditDate")
+                Return GetFilterValue(Of DateTime)(TABLE_NAME, "CreditDate", Nothing)
             End Get
         End Property
 
@@ -211,7 +211,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "OrderID", DbType.Int32, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of Integer)(TABLE_NAME, "OrderID")
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "OrderID", Nothing)
             End Get
         End Property
         Public WriteOnly Property OrderIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
@@ -243,7 +243,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "OrderTypeID", DbType.Int32, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of Integer)(TABLE_NAME, "OrderTypeID")
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "OrderTypeID", Nothing)
             End Get
         End Property
         Public WriteOnly Property OrderTypeIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
@@ -257,7 +257,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "PackCount", DbType.Int32, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of Integer)(TABLE_NAME, "PackCount")
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "PackCount", Nothing)
             End Get
         End Property
 
@@ -266,7 +266,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "PackQuantity", DbType.Int32, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of Integer)(TABLE_NAME, "PackQuantity")
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "PackQuantity", Nothing)
             End Get
         End Property
 
@@ -275,7 +275,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "PricePerUnit", DbType.Decimal, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of Decimal)(TABLE_NAME, "PricePerUnit")
+                Return GetFilterValue(Of Decimal)(TABLE_NAME, "PricePerUnit", Nothing)
             End Get
         End Property
 
@@ -284,7 +284,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "ChargeRate", DbType.Decimal, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of Decimal)(TABLE_NAME, "ChargeRate")
+                Return GetFilterValue(Of Decimal)(TABLE_NAME, "ChargeRate", Nothing)
             End Get
         End Property
 
@@ -293,7 +293,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "Quantity", DbType.Int32, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of Integer)(TABLE_NAME, "Quantity")
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "Quantity", Nothing)
             End Get
         End Property
 
@@ -302,7 +302,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "Total", DbType.Decimal, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of Decimal)(TABLE_NAME, "Total")
+                Return GetFilterValue(Of Decimal)(TABLE_NAME, "Total", Nothing)
             End Get
         End Property
 
@@ -329,7 +329,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "GSTApplicableProduct", DbType.Boolean, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of Boolean)(TABLE_NAME, "GSTApplicableProduct")
+                Return GetFilterValue(Of Boolean)(TABLE_NAME, "GSTApplicableProduct", Nothing)
             End Get
         End Property
 
@@ -338,7 +338,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "OrderDate", DbType.DateTime, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of DateTime)(TABLE_NAME, "OrderDate")
+                Return GetFilterValue(Of DateTime)(TABLE_NAME, "OrderDate", Nothing)
             End Get
         End Property
 
@@ -351,7 +351,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "RequiredDate", DbType.DateTime, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of DateTime)(TABLE_NAME, "RequiredDate")
+                Return GetFilterValue(Of DateTime)(TABLE_NAME, "RequiredDate", Nothing)
             End Get
         End Property
 
@@ -373,7 +373,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "UnitsPerPack", DbType.Double, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of Double)(TABLE_NAME, "UnitsPerPack")
+                Return GetFilterValue(Of Double)(TABLE_NAME, "UnitsPerPack", Nothing)
             End Get
         End Property
 
@@ -391,7 +391,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "TotalPrice", DbType.Decimal, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of Decimal)(TABLE_NAME, "TotalPrice")
+                Return GetFilterValue(Of Decimal)(TABLE_NAME, "TotalPrice", Nothing)
             End Get
         End Property
 
@@ -400,7 +400,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "TotalUnits", DbType.Decimal, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of Decimal)(TABLE_NAME, "TotalUnits")
+                Return GetFilterValue(Of Decimal)(TABLE_NAME, "TotalUnits", Nothing)
             End Get
         End Property
 

@@ -130,7 +130,7 @@ Partial Public Class vw_DalrovelPaymentInvoice
       Dim ivDate As DateTime? = dt.Rows(0).NzDate("InvoiceDate")
       ' The stored rate is a percentage, so a rate of 15 becomes 0.15. All rows use the rate for
       ' the first row's invoice date. If NzDate gives Nothing, reading .Value throws.
-      Dim gstRate As Decimal = GSTRate.GetGSTRate(ivDate.Value, mSysArgs) / 100
+      Dim gstRate As Decimal = DorleZa.BusinessObjects.GSTRate.GetGSTRate(ivDate.Value, mSysArgs) / 100
 
       For Each r As DataRow In dt.Rows
         Dim total As Decimal = r.NzDec("Total")

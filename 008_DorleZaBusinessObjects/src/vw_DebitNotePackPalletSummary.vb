@@ -325,8 +325,7 @@ Public Class vw_DebitNotePackPalletSummary
         <RadPropertyKey(TABLE_NAME, "DeletedDate")> _
         Public Property DeletedDate(Optional ByVal arithOperator As String = "=") As DateTime
             Get
-                ' Unlike the other getters, this call passes no third argument.
-                Return GetFilterValue(Of Date)(TABLE_NAME, "DeletedDate")
+                Return GetFilterValue(Of Date)(TABLE_NAME, "DeletedDate", Nothing)
             End Get
             Set(ByVal value As DateTime)
                 SetFilter(TABLE_NAME, "DeletedDate", DbType.DateTime, value, arithOperator)

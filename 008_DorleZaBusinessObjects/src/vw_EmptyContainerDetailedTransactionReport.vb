@@ -194,7 +194,7 @@
 
         Public Property SupplierId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "SupplierId", Nothing)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "SupplierId", Nothing)
             End Get
             Set(value As Integer)
                 SetFilter(TABLE_NAME, "SupplierId", System.Data.DbType.Int32, value, arithOperator)
@@ -212,7 +212,7 @@
         End Property
         Public Property SupplierCode(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "SupplierCode", Nothing)
+                Return GetFilterValue(Of String)(TABLE_NAME, "SupplierCode", Nothing)
             End Get
             Set(value As String)
                 ' String columns are sent as AnsiString, which is the non-Unicode DbType.
@@ -221,7 +221,7 @@
         End Property
         Public Property SupplierDescription(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "SupplierDescription", Nothing)
+                Return GetFilterValue(Of String)(TABLE_NAME, "SupplierDescription", Nothing)
             End Get
             Set(value As String)
                 SetFilter(TABLE_NAME, "SupplierDescription", System.Data.DbType.AnsiString, value, arithOperator)
@@ -229,7 +229,7 @@
         End Property
         Public Property EmptyContainerTypeId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "EmptyContainerTypeId", Nothing)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "EmptyContainerTypeId", Nothing)
             End Get
             Set(value As Integer)
                 SetFilter(TABLE_NAME, "EmptyContainerTypeId", System.Data.DbType.Int32, value, arithOperator)
@@ -242,7 +242,7 @@
         End Property
         Public Property EmptyContainerCode(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "EmptyContainerCode", Nothing)
+                Return GetFilterValue(Of String)(TABLE_NAME, "EmptyContainerCode", Nothing)
             End Get
             Set(value As String)
                 SetFilter(TABLE_NAME, "EmptyContainerCode", System.Data.DbType.AnsiString, value, arithOperator)
@@ -250,7 +250,7 @@
         End Property
         Public Property EmptyContainerDescription(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "EmptyContainerDescription", Nothing)
+                Return GetFilterValue(Of String)(TABLE_NAME, "EmptyContainerDescription", Nothing)
             End Get
             Set(value As String)
                 SetFilter(TABLE_NAME, "EmptyContainerDescription", System.Data.DbType.AnsiString, value, arithOperator)
@@ -258,7 +258,7 @@
         End Property
         Public Property Issued(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "Issued", Nothing)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "Issued", Nothing)
             End Get
             Set(value As Integer)
                 SetFilter(TABLE_NAME, "Issued", System.Data.DbType.Int32, value, arithOperator)
@@ -266,7 +266,7 @@
         End Property
         Public Property ReturnedEmpty(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "Returned Empty", Nothing)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "Returned Empty", Nothing)
             End Get
             Set(value As Integer)
                 SetFilter(TABLE_NAME, "Returned Empty", System.Data.DbType.Int32, value, arithOperator)
@@ -274,7 +274,7 @@
         End Property
         Public Property ProductIn(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "Product In", Nothing)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "Product In", Nothing)
             End Get
             Set(value As Integer)
                 SetFilter(TABLE_NAME, "Product In", System.Data.DbType.Int32, value, arithOperator)
@@ -282,7 +282,7 @@
         End Property
         Public Property Adjustments(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "Adjustments", Nothing)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "Adjustments", Nothing)
             End Get
             Set(value As Integer)
                 SetFilter(TABLE_NAME, "Adjustments", System.Data.DbType.Int32, value, arithOperator)
@@ -290,7 +290,7 @@
         End Property
         Public Property ContainerDespatched(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "Container Despatched", Nothing)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "Container Despatched", Nothing)
             End Get
             Set(value As Integer)
                 SetFilter(TABLE_NAME, "Container Despatched", System.Data.DbType.Int32, value, arithOperator)
@@ -298,7 +298,7 @@
         End Property
         Public Property ContainerUndespatched(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "Container Undespatched", Nothing)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "Container Undespatched", Nothing)
             End Get
             Set(value As Integer)
                 SetFilter(TABLE_NAME, "Container Undespatched", System.Data.DbType.Int32, value, arithOperator)
@@ -306,7 +306,7 @@
         End Property
         Public Property ContainerCredit(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "Container Credit", Nothing)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "Container Credit", Nothing)
             End Get
             Set(value As Integer)
                 SetFilter(TABLE_NAME, "Container Credit", System.Data.DbType.Int32, value, arithOperator)
@@ -314,7 +314,7 @@
         End Property
         Public Property ContainerCreditRemoved(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "Container Credit Removed", Nothing)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "Container Credit Removed", Nothing)
             End Get
             Set(value As Integer)
                 SetFilter(TABLE_NAME, "Container Credit Removed", System.Data.DbType.Int32, value, arithOperator)
@@ -322,7 +322,7 @@
         End Property
         Public Property ReceiptNumber(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "Receipt Number", Nothing)
+                Return GetFilterValue(Of String)(TABLE_NAME, "Receipt Number", Nothing)
             End Get
             Set(value As String)
                 SetFilter(TABLE_NAME, "Receipt Number", System.Data.DbType.AnsiString, value, arithOperator)
@@ -330,7 +330,7 @@
         End Property
         Public Property EmptyContainerTransactionTypeId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "EmptyContainerTransactionTypeId", Nothing)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "EmptyContainerTransactionTypeId", Nothing)
             End Get
             Set(value As Integer)
                 SetFilter(TABLE_NAME, "EmptyContainerTransactionTypeId", System.Data.DbType.Int32, value, arithOperator)
@@ -343,7 +343,7 @@
         End Property
         Public Property EmptyContainerTransactionNumber(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "Empty Container Transaction Number", Nothing)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "Empty Container Transaction Number", Nothing)
             End Get
             Set(value As Integer)
                 SetFilter(TABLE_NAME, "Empty Container Transaction Number", System.Data.DbType.Int32, value, arithOperator)
@@ -351,7 +351,7 @@
         End Property
         Public Property Reference(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "Reference", Nothing)
+                Return GetFilterValue(Of String)(TABLE_NAME, "Reference", Nothing)
             End Get
             Set(value As String)
                 SetFilter(TABLE_NAME, "Reference", System.Data.DbType.AnsiString, value, arithOperator)
@@ -359,7 +359,7 @@
         End Property
         Public Property EmptyContainerAccountId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(TABLE_NAME, "EmptyContainerAccountId", Nothing)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "EmptyContainerAccountId", Nothing)
             End Get
             Set(value As Integer)
                 SetFilter(TABLE_NAME, "EmptyContainerAccountId", System.Data.DbType.Int32, value, arithOperator)
@@ -372,7 +372,7 @@
         End Property
         Public Property EmptyContainerAccountCode(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "EmptyContainerAccountCode", Nothing)
+                Return GetFilterValue(Of String)(TABLE_NAME, "EmptyContainerAccountCode", Nothing)
             End Get
             Set(value As String)
                 SetFilter(TABLE_NAME, "EmptyContainerAccountCode", System.Data.DbType.AnsiString, value, arithOperator)
@@ -380,7 +380,7 @@
         End Property
         Public Property EmptyContainerAccountDescription(Optional arithOperator As String = "=") As String
             Get
-                Return GetFilterValue(TABLE_NAME, "EmptyContainerAccountDescription", Nothing)
+                Return GetFilterValue(Of String)(TABLE_NAME, "EmptyContainerAccountDescription", Nothing)
             End Get
             Set(value As String)
                 SetFilter(TABLE_NAME, "EmptyContainerAccountDescription", System.Data.DbType.AnsiString, value, arithOperator)

@@ -144,7 +144,7 @@ Imports System.Runtime.Serialization
             ' ListAsDataTableColumnIndex still list it.
             If dt.Columns.Contains("SortOrder") Then dt.Columns.Remove("SortOrder")
 
-            Dim reg = DorleZa.RegistryWrappers.Registry.AppReg(mSysArgs)
+            Dim reg = Registry.AppReg(mSysArgs)
             ' Job Number is replaced only when the registry setting equals 2. For any other value
             ' the Job Number from the view is returned unchanged, and the loop below does nothing.
             Dim UsingJobNumbers As Boolean = reg.DefaultJobNumberId = 2

@@ -120,7 +120,7 @@ Public Class vw_MasterPurchaseOrderReportOperationalCosts
 					If gstMode = GSTModeHelper.GSTMode.Inclusive OrElse CBool(row("GSTApplicable")) Then
 						' The rate is looked up per row from its own order date, so rows in
 						' one result can carry different rates.
-						Dim gstRate As Decimal = GSTRate.GetGSTRate(row.NzDate("DateOrdered").Value, mSysArgs)
+						Dim gstRate As Decimal = DorleZa.BusinessObjects.GSTRate.GetGSTRate(row.NzDate("DateOrdered").Value, mSysArgs)
 						' A zero or negative rate leaves Gst as DBNull rather than 0, so a
 						' missing rate reads the same as no GST.
 						If gstRate > 0 Then

@@ -72,7 +72,7 @@ Public Class vw_OrderDespatchList
 		Dim invConfig As New InvoiceConfiguration(mSysArgs)
 		' If the sales invoice configuration cannot be opened, the list is built exactly as when
 		' approval is not required: no CTE, no Approved column and no join.
-		If invConfig.OpenRecordByInvoiceTypeId(InvoiceTypeEnum.SalesInvoice).IsSuccessful Then
+		If invConfig.OpenRecordByInvoiceTypeId(InvoiceType.InvoiceTypeIndex.SalesInvoice).IsSuccessful Then
 			If invConfig.RequiresApproval Then
 				' WITH must open the statement, which is why this text is prepended in front of
 				' SELECT rather than joined in later. Grouping by DespatchID and InvoiceTypeId,
@@ -92,7 +92,7 @@ WHERE
 (InvoiceApproval.InvoiceTypeId = {0})
 GROUP BY
 Despatch.DespatchID,
-InvoiceApproval.InvoiceTypeId)", CInt(InvoiceTypeEnum.SalesInvoice))
+InvoiceApproval.InvoiceTypeId)", CInt(InvoiceType.InvoiceTypeIndex.SalesInvoice))
 
 				' The CAST to bit makes Approved a Boolean column in the DataTable instead of an
 				' integer. The column exists only when the sales invoice configuration opens and

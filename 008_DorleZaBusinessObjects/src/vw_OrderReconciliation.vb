@@ -245,7 +245,7 @@ Public Class vw_OrderReconciliation
             Get
                 ' Nothing converted to Date is the default Date value, 1 January 0001, so that
                 ' value is returned when no date comes back. Check for it rather than for Nothing.
-                Return GetFilterValue(TABLE_NAME, FieldNames.PackedOnDate, Nothing)
+                Return GetFilterValue(Of Date)(TABLE_NAME, FieldNames.PackedOnDate, Nothing)
             End Get
             Set(ByVal value As Date)
                 SetFilter(TABLE_NAME, FieldNames.PackedOnDate, DbType.DateTime, value, arithOperator)
@@ -264,7 +264,7 @@ Public Class vw_OrderReconciliation
             Get
                 ' As with PackedOnDate, the Date result here is 1 January 0001 when no value comes
                 ' back, never Nothing.
-                Return GetFilterValue(TABLE_NAME, FieldNames.HarvestDate, Nothing)
+                Return GetFilterValue(Of Date)(TABLE_NAME, FieldNames.HarvestDate, Nothing)
             End Get
             Set(ByVal value As Date)
                 SetFilter(TABLE_NAME, FieldNames.HarvestDate, DbType.DateTime, value, arithOperator)

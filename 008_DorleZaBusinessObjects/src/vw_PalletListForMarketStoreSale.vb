@@ -93,6 +93,15 @@ Public Class vw_PalletListForMarketStoreSale
     Public Class FilterArguments
         Inherits Torvovia.Core.BaseFilterArguments
         ''' <summary>
+        ''' The same filter as PackDates, under the name callers use.
+        ''' </summary>
+        Public WriteOnly Property PackDate(Optional ByVal arithOperator As String = "=") As List(Of Date)
+            Set(ByVal value As List(Of Date))
+                PackDates(arithOperator) = value
+            End Set
+        End Property
+
+        ''' <summary>
         ''' This is the list form of PackedDate. It filters the same PackedDate column as
         ''' PackedDate and PackedDateRangeSet.
         ''' </summary>

@@ -73,6 +73,11 @@ Public Class vw_PalletListForReturn
 
     End Function
 
+    ''' <summary>
+    ''' The PalletNumber column of a row; MasterDetailDebitDataProvider groups and relates on its name.
+    ''' </summary>
+    Public Property PalletNumber As String
+
     Public ReadOnly Property TableName() As String
         Get
             Return TABLE_NAME

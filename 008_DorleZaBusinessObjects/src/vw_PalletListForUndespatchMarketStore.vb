@@ -134,6 +134,15 @@ Public Class vw_PalletListForUndespatchMarketStore
         Inherits Torvovia.Core.BaseFilterArguments
 
         ''' <summary>
+        ''' The same filter as PackDates, under the name callers use.
+        ''' </summary>
+        Public WriteOnly Property PackDate(Optional ByVal arithOperator As String = "=") As System.Collections.Generic.List(Of System.DateTime)
+            Set(ByVal value As System.Collections.Generic.List(Of System.DateTime))
+                PackDates(arithOperator) = value
+            End Set
+        End Property
+
+        ''' <summary>
         ''' Filters the same PackedDate column as PackedDate and PackedDateRangeSet, but takes a
         ''' list of dates and has no getter.
         ''' </summary>

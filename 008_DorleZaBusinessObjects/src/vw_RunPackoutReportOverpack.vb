@@ -285,7 +285,7 @@ Public Class vw_RunPackoutReportOverpack
 
         Public Property StartDateTime(Optional ByVal arithOperator As String = "=") As Date
             Get
-                Return GetFilterValue(TABLE_NAME, "StartDateTime", Nothing)
+                Return GetFilterValue(Of Date)(TABLE_NAME, "StartDateTime", Nothing)
             End Get
             Set(ByVal Value As Date)
                 SetFilter(TABLE_NAME, "StartDateTime", DbType.DateTime, Value, arithOperator)
@@ -298,7 +298,7 @@ Public Class vw_RunPackoutReportOverpack
 
         Public Property EndDateTime(Optional ByVal arithOperator As String = "=") As Date
             Get
-                Return GetFilterValue(TABLE_NAME, "EndDateTime", Nothing)
+                Return GetFilterValue(Of Date)(TABLE_NAME, "EndDateTime", Nothing)
             End Get
             Set(ByVal Value As Date)
                 SetFilter(TABLE_NAME, "EndDateTime", DbType.DateTime, Value, arithOperator)
@@ -812,7 +812,7 @@ Public Class vw_RunPackoutReportOverpack
 
         Public Property HarvestDate(Optional ByVal arithOperator As String = "=") As Date
             Get
-                Return GetFilterValue(TABLE_NAME, "HarvestDate", Nothing)
+                Return GetFilterValue(Of Date)(TABLE_NAME, "HarvestDate", Nothing)
             End Get
             Set(ByVal Value As Date)
                 SetFilter(TABLE_NAME, "HarvestDate", DbType.DateTime, Value, arithOperator)

@@ -17,6 +17,12 @@ Public Class vw_TabletTruckLoadDespatchingData
 
     Public Const TABLE_NAME As String = "vw_TabletTruckLoadDespatchingData"
 
+    ' Values the filter getters return when no filter is set.
+    Private Const NULL_STRING As String = ""
+    Private Const NULL_INTEGER As Integer = Integer.MinValue
+    Private Const NULL_DECIMAL As Decimal = Decimal.MinValue
+    Private Shared ReadOnly NULL_DATE As Date = Date.MinValue
+
     ''' <summary>
     ''' Maps a property name, as used in filter expressions, to the view column name. Any name not
     ''' listed throws NotSupportedException, so a property added to the view must also be added here

@@ -54,7 +54,6 @@ Imports Torvovia.Core
         Dim lstrRoles As String = ""
         Dim lstrSelect As String
         Dim lstrWhere As String
-        Dim ldbCommand As System.Data.Common.DbCommand
         Dim ldtTable As DataTable
 
         'Pass back the Open Record Select

@@ -259,6 +259,11 @@ namespace DorleZa.RegistryWrappers {
       set { SetValue(SECTION_Organisation, KEY_OrganisationEmail, value); }
     }
 
+    public string OrgCertNumber {
+      get { return GetValue(SECTION_Organisation, KEY_OrgCertNumber, ""); }
+      set { SetValue(SECTION_Organisation, KEY_OrgCertNumber, value); }
+    }
+
     public string OrganisationGstNumber {
       get { return GetValue(SECTION_Organisation, KEY_OrganisationGstNumber, ""); }
       set { SetValue(SECTION_Organisation, KEY_OrganisationGstNumber, value); }
@@ -561,6 +566,297 @@ namespace DorleZa.RegistryWrappers {
     {
       get { return GetBoolean(SECTION_General, KEY_General_EnableOrderSizeMatching, false); }
       set { SetBoolean(SECTION_General, KEY_General_EnableOrderSizeMatching, value); }
+    }
+
+    public bool CommentsOnInwardsReceipt
+    {
+      get { return GetBoolean(SECTION_General, KEY_CommentsOnInwardsReceipt, false); }
+      set { SetBoolean(SECTION_General, KEY_CommentsOnInwardsReceipt, value); }
+    }
+
+    public bool EnableDetailedTracking
+    {
+      get { return GetBoolean(SECTION_General, KEY_EnableDetailedTracking, false); }
+      set { SetBoolean(SECTION_General, KEY_EnableDetailedTracking, value); }
+    }
+
+    public bool EnablePackrunPalletAllocation
+    {
+      get { return GetBoolean(SECTION_General, KEY_EnablePackrunPalletAllocation, false); }
+      set { SetBoolean(SECTION_General, KEY_EnablePackrunPalletAllocation, value); }
+    }
+
+    public bool MarketValidationOnPackrun
+    {
+      get { return GetBoolean(SECTION_General, KEY_MarketValidationOnPackrun, false); }
+      set { SetBoolean(SECTION_General, KEY_MarketValidationOnPackrun, value); }
+    }
+
+    public bool PickTypeOnPallet
+    {
+      get { return GetBoolean(SECTION_General, KEY_PickTypeOnPallet, false); }
+      set { SetBoolean(SECTION_General, KEY_PickTypeOnPallet, value); }
+    }
+
+    public bool PickTypeOnReceipt
+    {
+      get { return GetBoolean(SECTION_General, KEY_PickTypeOnReceipt, false); }
+      set { SetBoolean(SECTION_General, KEY_PickTypeOnReceipt, value); }
+    }
+
+    public bool PriceBasedOnOrderDate
+    {
+      get { return GetBoolean(SECTION_General, KEY_PriceBasedOnOrderDate, false); }
+      set { SetBoolean(SECTION_General, KEY_PriceBasedOnOrderDate, value); }
+    }
+
+    public bool ShowLastOrderPriceOnOrderLine
+    {
+      get { return GetBoolean(SECTION_General, KEY_ShowLastOrderPriceOnOrderLine, false); }
+      set { SetBoolean(SECTION_General, KEY_ShowLastOrderPriceOnOrderLine, value); }
+    }
+
+    public bool SpecifyIntendedStorageAtReceipt
+    {
+      get { return GetBoolean(SECTION_General, KEY_SpecifyIntendedStorageAtReceipt, false); }
+      set { SetBoolean(SECTION_General, KEY_SpecifyIntendedStorageAtReceipt, value); }
+    }
+
+    public bool SupervisorOnPackrun
+    {
+      get { return GetBoolean(SECTION_General, KEY_SupervisorOnPackrun, false); }
+      set { SetBoolean(SECTION_General, KEY_SupervisorOnPackrun, value); }
+    }
+
+    public bool UnderAllocationWarning
+    {
+      get { return GetBoolean(SECTION_General, KEY_UnderAllocationWarning, false); }
+      set { SetBoolean(SECTION_General, KEY_UnderAllocationWarning, value); }
+    }
+
+    public bool UseBelneFenFruitDocs
+    {
+      get { return GetBoolean(SECTION_General, KEY_UseBelneFenFruitDocs, false); }
+      set { SetBoolean(SECTION_General, KEY_UseBelneFenFruitDocs, value); }
+    }
+
+    public bool UseInwardsReceiptStatus
+    {
+      get { return GetBoolean(SECTION_General, KEY_UseInwardsReceiptStatus, false); }
+      set { SetBoolean(SECTION_General, KEY_UseInwardsReceiptStatus, value); }
+    }
+
+    public bool UsePurchaseOrderGroups
+    {
+      get { return GetBoolean(SECTION_General, KEY_UsePurchaseOrderGroups, false); }
+      set { SetBoolean(SECTION_General, KEY_UsePurchaseOrderGroups, value); }
+    }
+
+    public bool UseSouthernPackersDocs
+    {
+      get { return GetBoolean(SECTION_General, KEY_UseSouthernPackersDocs, false); }
+      set { SetBoolean(SECTION_General, KEY_UseSouthernPackersDocs, value); }
+    }
+
+    public bool UseWelvafenDocs
+    {
+      get { return GetBoolean(SECTION_General, KEY_UseWelvafenDocs, false); }
+      set { SetBoolean(SECTION_General, KEY_UseWelvafenDocs, value); }
+    }
+
+    public int BankAccountFormatId
+    {
+      get { return GetInteger(SECTION_General, KEY_BankAccountFormatId, 1); }
+      set { SetInteger(SECTION_General, KEY_BankAccountFormatId, value); }
+    }
+
+    public int DefaultOrderlineVersionReasonId
+    {
+      get { return GetInteger(SECTION_General, KEY_DefaultOrderlineVersionReasonId, 0); }
+      set { SetInteger(SECTION_General, KEY_DefaultOrderlineVersionReasonId, value); }
+    }
+
+    public int MarketStoreExportFormat
+    {
+      get { return GetInteger(SECTION_General, KEY_MarketStoreExportFormat, 1); }
+      set { SetInteger(SECTION_General, KEY_MarketStoreExportFormat, value); }
+    }
+
+    public string DefaultOrderVersionReason
+    {
+      get { return GetValue(SECTION_General, KEY_DefaultOrderVersionReason, ""); }
+      set { SetValue(SECTION_General, KEY_DefaultOrderVersionReason, value); }
+    }
+
+    public string MarketStoreExportPath
+    {
+      get { return GetValue(SECTION_General, KEY_MarketStoreExportPath, ""); }
+      set { SetValue(SECTION_General, KEY_MarketStoreExportPath, value); }
+    }
+
+    public string MYOBBranch
+    {
+      get { return GetValue(SECTION_General, KEY_MYOBBranch, ""); }
+      set { SetValue(SECTION_General, KEY_MYOBBranch, value); }
+    }
+
+    public string PurchaseOrderNotificationEmails
+    {
+      get { return GetValue(SECTION_General, KEY_PurchaseOrderNotificationEmails, ""); }
+      set { SetValue(SECTION_General, KEY_PurchaseOrderNotificationEmails, value); }
+    }
+
+
+    public bool DisplayAltPalletNumberOnDespachDocs
+    {
+      get { return GetBoolean(SECTION_General, KEY_DisplayAltPalletNumberOnDespachDocs, false); }
+      set { SetBoolean(SECTION_General, KEY_DisplayAltPalletNumberOnDespachDocs, value); }
+    }
+
+    public bool EnableOrderVersioning
+    {
+      get { return GetBoolean(SECTION_General, KEY_EnableOrderVersioning, false); }
+      set { SetBoolean(SECTION_General, KEY_EnableOrderVersioning, value); }
+    }
+
+    public bool PortEdiIncludeTareInGrossWeight
+    {
+      get { return GetBoolean(SECTION_General, KEY_PortEdiIncludeTareInGrossWeight, false); }
+      set { SetBoolean(SECTION_General, KEY_PortEdiIncludeTareInGrossWeight, value); }
+    }
+
+    public bool SelroLiaDocuments
+    {
+      get { return GetBoolean(SECTION_General, KEY_SelroLiaDocuments, false); }
+      set { SetBoolean(SECTION_General, KEY_SelroLiaDocuments, value); }
+    }
+
+    public bool SenddHuToQualityasPackType
+    {
+      get { return GetBoolean(SECTION_General, KEY_SenddHuToQualityasPackType, false); }
+      set { SetBoolean(SECTION_General, KEY_SenddHuToQualityasPackType, value); }
+    }
+
+    public bool UseGalnoZosDocs
+    {
+      get { return GetBoolean(SECTION_General, KEY_UseGalnoZosDocs, false); }
+      set { SetBoolean(SECTION_General, KEY_UseGalnoZosDocs, value); }
+    }
+
+    public bool UseJalsalinDocuments
+    {
+      get { return GetBoolean(SECTION_General, KEY_UseJalsalinDocuments, false); }
+      set { SetBoolean(SECTION_General, KEY_UseJalsalinDocuments, value); }
+    }
+
+    public bool UsePackagingTagsForPalletisation
+    {
+      get { return GetBoolean(SECTION_General, KEY_UsePackagingTagsForPalletisation, false); }
+      set { SetBoolean(SECTION_General, KEY_UsePackagingTagsForPalletisation, value); }
+    }
+
+    public int DefaultCustomerId
+    {
+      get { return GetInteger(SECTION_General, KEY_DefaultCustomerId, 0); }
+      set { SetInteger(SECTION_General, KEY_DefaultCustomerId, value); }
+    }
+
+    public int DefaultOrderStatusId
+    {
+      get { return GetInteger(SECTION_General, KEY_DefaultOrderStatusId, 0); }
+      set { SetInteger(SECTION_General, KEY_DefaultOrderStatusId, value); }
+    }
+
+    public int DefaultShipmentTypeId
+    {
+      get { return GetInteger(SECTION_General, KEY_DefaultShipmentTypeId, 0); }
+      set { SetInteger(SECTION_General, KEY_DefaultShipmentTypeId, value); }
+    }
+
+    public string AccountingAPICompany
+    {
+      get { return GetValue(SECTION_General, KEY_AccountingAPICompany, ""); }
+      set { SetValue(SECTION_General, KEY_AccountingAPICompany, value); }
+    }
+
+    public string AccountingAPIPassword
+    {
+      get { return GetValue(SECTION_General, KEY_AccountingAPIPassword, ""); }
+      set { SetValue(SECTION_General, KEY_AccountingAPIPassword, value); }
+    }
+
+    public string AccountingAPIUrl
+    {
+      get { return GetValue(SECTION_General, KEY_AccountingAPIUrl, ""); }
+      set { SetValue(SECTION_General, KEY_AccountingAPIUrl, value); }
+    }
+
+    public string AccountingAPIUserName
+    {
+      get { return GetValue(SECTION_General, KEY_AccountingAPIUserName, ""); }
+      set { SetValue(SECTION_General, KEY_AccountingAPIUserName, value); }
+    }
+
+    public string EDIEntity
+    {
+      get { return GetValue(SECTION_General, KEY_EDIEntity, ""); }
+      set { SetValue(SECTION_General, KEY_EDIEntity, value); }
+    }
+
+    public string PortEdiEmail
+    {
+      get { return GetValue(SECTION_General, KEY_PortEdiEmail, ""); }
+      set { SetValue(SECTION_General, KEY_PortEdiEmail, value); }
+    }
+
+    public string PortOriginCode
+    {
+      get { return GetValue(SECTION_General, KEY_PortOriginCode, ""); }
+      set { SetValue(SECTION_General, KEY_PortOriginCode, value); }
+    }
+
+    public string PurchaseOrderFtpDirectory
+    {
+      get { return GetValue(SECTION_General, KEY_PurchaseOrderFtpDirectory, ""); }
+      set { SetValue(SECTION_General, KEY_PurchaseOrderFtpDirectory, value); }
+    }
+
+    public string PurchaseOrderFtpPassword
+    {
+      get { return GetValue(SECTION_General, KEY_PurchaseOrderFtpPassword, ""); }
+      set { SetValue(SECTION_General, KEY_PurchaseOrderFtpPassword, value); }
+    }
+
+    public string PurchaseOrderFtpUrl
+    {
+      get { return GetValue(SECTION_General, KEY_PurchaseOrderFtpUrl, ""); }
+      set { SetValue(SECTION_General, KEY_PurchaseOrderFtpUrl, value); }
+    }
+
+    public string PurchaseOrderFtpUsername
+    {
+      get { return GetValue(SECTION_General, KEY_PurchaseOrderFtpUsername, ""); }
+      set { SetValue(SECTION_General, KEY_PurchaseOrderFtpUsername, value); }
+    }
+
+    public string SenderOrganisation
+    {
+      get { return GetValue(SECTION_General, KEY_SenderOrganisation, ""); }
+      set { SetValue(SECTION_General, KEY_SenderOrganisation, value); }
+    }
+
+
+    public bool ShowPackagingSummaryOnDeliveryDocket
+    {
+      get { return GetBoolean(SECTION_General, KEY_ShowPackagingSummaryOnDeliveryDocket, false); }
+      set { SetBoolean(SECTION_General, KEY_ShowPackagingSummaryOnDeliveryDocket, value); }
+    }
+
+
+    public bool OverrideDalvatroLabelTags
+    {
+      get { return GetBoolean(SECTION_General, KEY_OverrideDalvatroLabelTags, false); }
+      set { SetBoolean(SECTION_General, KEY_OverrideDalvatroLabelTags, value); }
     }
 
   }

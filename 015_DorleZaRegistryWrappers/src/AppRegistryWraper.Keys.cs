@@ -8,6 +8,10 @@ namespace DorleZa.RegistryWrappers
         // A key name is the constant's name without KEY_ (and without the section, as in KEY_General_X).
         private const string SECTION_General = "General";
         private const string SECTION_Organisation = "Organisation";
+        private const string KEY_AccountingAPICompany = "AccountingAPICompany";
+        private const string KEY_AccountingAPIPassword = "AccountingAPIPassword";
+        private const string KEY_AccountingAPIUrl = "AccountingAPIUrl";
+        private const string KEY_AccountingAPIUserName = "AccountingAPIUserName";
         private const string KEY_ALRATRAProduceIds = "ALRATRAProduceIds";
         private const string KEY_AbnNumber = "AbnNumber";
         private const string KEY_AccountingSystemId = "AccountingSystemId";
@@ -74,6 +78,7 @@ namespace DorleZa.RegistryWrappers
         private const string KEY_AutoTransferLogFilePath = "AutoTransferLogFilePath";
         private const string KEY_AutomaticallyCreateFirstDespatchForOrder = "AutomaticallyCreateFirstDespatchForOrder";
         private const string KEY_AvgBinForPackPeriod = "AvgBinForPackPeriod";
+        private const string KEY_BankAccountFormatId = "BankAccountFormatId";
         private const string KEY_BCGrowerPaymentGlCode = "BCGrowerPaymentGlCode";
         private const string KEY_BCGrowerPaymentGlDescription = "BCGrowerPaymentGlDescription";
         private const string KEY_BankDetails = "BankDetails";
@@ -106,13 +111,20 @@ namespace DorleZa.RegistryWrappers
         private const string KEY_ClientID = "ClientID";
         private const string KEY_ClientSQL = "ClientSQL";
         private const string KEY_CloudStorageConnectionString = "CloudStorageConnectionString";
+        private const string KEY_CommentsOnInwardsReceipt = "CommentsOnInwardsReceipt";
         private const string KEY_CompileDespatchDocumentsforEmailing = "CompileDespatchDocumentsforEmailing";
         private const string KEY_ConsignmentDeclaration = "ConsignmentDeclaration";
         private const string KEY_CreateStockByPallet = "CreateStockByPallet";
         private const string KEY_CustomPlantingNumbers = "CustomPlantingNumbers";
         private const string KEY_CustomerGroupByPackjob = "CustomerGroupByPackjob";
         private const string KEY_DEFAULT_TRANSPORT_COMPANY = "DEFAULT_TRANSPORT_COMPANY";
+        private const string KEY_DefaultCustomerId = "DefaultCustomerId";
+        private const string KEY_DefaultOrderlineVersionReasonId = "DefaultOrderlineVersionReasonId";
+        private const string KEY_DefaultOrderStatusId = "DefaultOrderStatusId";
+        private const string KEY_DefaultOrderVersionReason = "DefaultOrderVersionReason";
+        private const string KEY_DefaultShipmentTypeId = "DefaultShipmentTypeId";
         private const string KEY_DIRECTSALES_ORDERTYPE = "DIRECTSALES_ORDERTYPE";
+        private const string KEY_DisplayAltPalletNumberOnDespachDocs = "DisplayAltPalletNumberOnDespachDocs";
         private const string KEY_DOCTypeId = "DOCTypeId";
         private const string KEY_DatabaseMaintenanceEnableServerRestart = "DatabaseMaintenanceEnableServerRestart";
         private const string KEY_DatabaseMaintenanceEnabled = "DatabaseMaintenanceEnabled";
@@ -207,6 +219,10 @@ namespace DorleZa.RegistryWrappers
         private const string KEY_DocVersion = "DocVersion";
         private const string KEY_DoiCompanyPrefix = "DoiCompanyPrefix";
         private const string KEY_DowngradeOnPalletisation = "DowngradeOnPalletisation";
+        private const string KEY_EDIEntity = "EDIEntity";
+        private const string KEY_EnableDetailedTracking = "EnableDetailedTracking";
+        private const string KEY_EnableOrderVersioning = "EnableOrderVersioning";
+        private const string KEY_EnablePackrunPalletAllocation = "EnablePackrunPalletAllocation";
         private const string KEY_EXPORT_PACKHOUSE_NO = "EXPORT_PACKHOUSE_NO";
         private const string KEY_EditSalesInvoiceDate = "EditSalesInvoiceDate";
         private const string KEY_EmailServiceSendLimit = "EmailServiceSendLimit";
@@ -426,6 +442,9 @@ namespace DorleZa.RegistryWrappers
         private const string KEY_ManuallySetHarvestEventIdentifier = "ManuallySetHarvestEventIdentifier";
         private const string KEY_Marketer = "Marketer";
         private const string KEY_MarketerBySupplier = "MarketerBySupplier";
+        private const string KEY_MarketStoreExportFormat = "MarketStoreExportFormat";
+        private const string KEY_MarketStoreExportPath = "MarketStoreExportPath";
+        private const string KEY_MarketValidationOnPackrun = "MarketValidationOnPackrun";
         private const string KEY_MergeEmailsWhenSending = "MergeEmailsWhenSending";
         private const string KEY_MgEdiExportPath = "MgEdiExportPath";
         private const string KEY_MgEdiTestMode = "MgEdiTestMode";
@@ -444,6 +463,7 @@ namespace DorleZa.RegistryWrappers
         private const string KEY_MyobARConsolidateInvoiceData = "MyobARConsolidateInvoiceData";
         private const string KEY_MyobARInvoiceProductCode = "MyobARInvoiceProductCode";
         private const string KEY_MyobArPOAccountNumber = "MyobArPOAccountNumber";
+        private const string KEY_MYOBBranch = "MYOBBranch";
         private const string KEY_NEXT_PACKNUMBER = "NEXT_PACKNUMBER";
         private const string KEY_NEXT_PALLETNUMBER = "NEXT_PALLETNUMBER";
         private const string KEY_NZGAP_ExpiryDate = "NZGAP_ExpiryDate";
@@ -487,6 +507,8 @@ namespace DorleZa.RegistryWrappers
         private const string KEY_OrganisationPhone = "OrganisationPhone";
         private const string KEY_OrganisationReportFooter = "OrganisationReportFooter";
         private const string KEY_OrganisationWebsite = "OrganisationWebsite";
+        private const string KEY_OrgCertNumber = "OrgCertNumber";
+        private const string KEY_OverrideDalvatroLabelTags = "OverrideDalvatroLabelTags";
         private const string KEY_OverrideStrictDespatchModeForTransfers = "OverrideStrictDespatchModeForTransfers";
         private const string KEY_PDLColour = "PDLColour";
         private const string KEY_PackSummaryMaxRetries = "PackSummaryMaxRetries";
@@ -535,12 +557,16 @@ namespace DorleZa.RegistryWrappers
         private const string KEY_PickerImportFileLocation = "PickerImportFileLocation";
         private const string KEY_PickerIntegrationType = "PickerIntegrationType";
         private const string KEY_PickerPayrollCodeLength = "PickerPayrollCodeLength";
+        private const string KEY_PickTypeOnPallet = "PickTypeOnPallet";
+        private const string KEY_PickTypeOnReceipt = "PickTypeOnReceipt";
         private const string KEY_PnlServiceDaysBackToCalculate = "PnlServiceDaysBackToCalculate";
         private const string KEY_PnlServiceEnabled = "PnlServiceEnabled";
         private const string KEY_PnlServiceSeasonId = "PnlServiceSeasonId";
         private const string KEY_PnlServiceSendTime = "PnlServiceSendTime";
         private const string KEY_PoolSalesByTCE = "PoolSalesByTCE";
         private const string KEY_PopInvoiceNumFromExtRef = "PopInvoiceNumFromExtRef";
+        private const string KEY_PortEdiEmail = "PortEdiEmail";
+        private const string KEY_PortEdiIncludeTareInGrossWeight = "PortEdiIncludeTareInGrossWeight";
         private const string KEY_PortEdiPassword = "PortEdiPassword";
         private const string KEY_PortEdiRemoteDirectory = "PortEdiRemoteDirectory";
         private const string KEY_PortEdiSFTPDictionary = "PortEdiSFTPDictionary";
@@ -548,6 +574,7 @@ namespace DorleZa.RegistryWrappers
         private const string KEY_PortEdiUseSFTP = "PortEdiUseSFTP";
         private const string KEY_PortEdiUsername = "PortEdiUsername";
         private const string KEY_PortalInventoryFormatId = "PortalInventoryFormatId";
+        private const string KEY_PortOriginCode = "PortOriginCode";
         private const string KEY_PostReceiptBucketScanning = "PostReceiptBucketScanning";
         private const string KEY_PreventBinOverFilling = "PreventBinOverFilling";
         private const string KEY_PreventDeletionFormExportedPurchaseOrders = "PreventDeletionFormExportedPurchaseOrders";
@@ -557,6 +584,7 @@ namespace DorleZa.RegistryWrappers
         private const string KEY_PreventPalletisationOnCompletedPackruns = "PreventPalletisationOnCompletedPackruns";
         private const string KEY_PreventPalletisedStockDeletionOnCompletedRuns = "PreventPalletisedStockDeletionOnCompletedRuns";
         private const string KEY_PreventReceiptAfterPurchaseOrder = "PreventReceiptAfterPurchaseOrder";
+        private const string KEY_PriceBasedOnOrderDate = "PriceBasedOnOrderDate";
         private const string KEY_PriceByKg = "PriceByKg";
         private const string KEY_PricedByDefault = "PricedByDefault";
         private const string KEY_PrintBaseLabelWithFirstTempPack = "PrintBaseLabelWithFirstTempPack";
@@ -571,8 +599,13 @@ namespace DorleZa.RegistryWrappers
         private const string KEY_ProductionCompanyName = "ProductionCompanyName";
         private const string KEY_ProductionPlanNextFreeNumberIncrement = "ProductionPlanNextFreeNumberIncrement";
         private const string KEY_PurchaseOrderDownloadInterval = "PurchaseOrderDownloadInterval";
+        private const string KEY_PurchaseOrderFtpDirectory = "PurchaseOrderFtpDirectory";
         private const string KEY_PurchaseOrderFTPFingerPrint = "PurchaseOrderFTPFingerPrint";
+        private const string KEY_PurchaseOrderFtpPassword = "PurchaseOrderFtpPassword";
+        private const string KEY_PurchaseOrderFtpUrl = "PurchaseOrderFtpUrl";
+        private const string KEY_PurchaseOrderFtpUsername = "PurchaseOrderFtpUsername";
         private const string KEY_PurchaseOrderImportTypeId = "PurchaseOrderImportTypeId";
+        private const string KEY_PurchaseOrderNotificationEmails = "PurchaseOrderNotificationEmails";
         private const string KEY_PurchaseOrderPricedbyDefault = "PurchaseOrderPricedbyDefault";
         private const string KEY_PurchaseOrderUseSSL = "PurchaseOrderUseSSL";
         private const string KEY_QualityManagerConnectionString = "QualityManagerConnectionString";
@@ -590,7 +623,13 @@ namespace DorleZa.RegistryWrappers
         private const string KEY_ReportingExportGradeIds = "ReportingExportGradeIds";
         private const string KEY_ReverseCreditToCustomer = "ReverseCreditToCustomer";
         private const string KEY_ReworkRunReportFormatId = "ReworkRunReportFormatId";
+        private const string KEY_SelroLiaDocuments = "SelroLiaDocuments";
+        private const string KEY_SenddHuToQualityasPackType = "SenddHuToQualityasPackType";
+        private const string KEY_SenderOrganisation = "SenderOrganisation";
+        private const string KEY_ShowLastOrderPriceOnOrderLine = "ShowLastOrderPriceOnOrderLine";
+        private const string KEY_ShowPackagingSummaryOnDeliveryDocket = "ShowPackagingSummaryOnDeliveryDocket";
         private const string KEY_SMTPServerPath = "SMTPServerPath";
+        private const string KEY_SpecifyIntendedStorageAtReceipt = "SpecifyIntendedStorageAtReceipt";
         private const string KEY_SSCC_APP_ID = "SSCC_APP_ID";
         private const string KEY_SSCC_EAN_CODE = "SSCC_EAN_CODE";
         private const string KEY_SSCC_PACK_IND = "SSCC_PACK_IND";
@@ -672,6 +711,7 @@ namespace DorleZa.RegistryWrappers
         private const string KEY_StoredCostServiceCalculationTime = "StoredCostServiceCalculationTime";
         private const string KEY_StrictAllocationValidation = "StrictAllocationValidation";
         private const string KEY_SummaryOnInwardsReceipt = "SummaryOnInwardsReceipt";
+        private const string KEY_SupervisorOnPackrun = "SupervisorOnPackrun";
         private const string KEY_SupplierPaymentDocName = "SupplierPaymentDocName";
         private const string KEY_SupplyPlanImportConnectionString = "SupplyPlanImportConnectionString";
         private const string KEY_SupplyPlanImportView = "SupplyPlanImportView";
@@ -694,6 +734,7 @@ namespace DorleZa.RegistryWrappers
         private const string KEY_TwoICCurrentToken = "TwoICCurrentToken";
         private const string KEY_TwoICCurrentTokenExpiry = "TwoICCurrentTokenExpiry";
         private const string KEY_TwoICDataBaseId = "TwoICDataBaseId";
+        private const string KEY_UnderAllocationWarning = "UnderAllocationWarning";
         private const string KEY_UnknownPickerId = "UnknownPickerId";
         private const string KEY_UpdateGraderTemplatesFromMasterData = "UpdateGraderTemplatesFromMasterData";
         private const string KEY_UpdatePlantings = "UpdatePlantings";
@@ -702,6 +743,7 @@ namespace DorleZa.RegistryWrappers
         private const string KEY_UseAlternateConnectionForScanTipping = "UseAlternateConnectionForScanTipping";
         private const string KEY_UseAlternatePalletNumbers = "UseAlternatePalletNumbers";
         private const string KEY_UseAlternativePaymentInvoice = "UseAlternativePaymentInvoice";
+        private const string KEY_UseBelneFenFruitDocs = "UseBelneFenFruitDocs";
         private const string KEY_UseBrasaZaquashDocuments = "UseBrasaZaquashDocuments";
         private const string KEY_UseBulkMethods = "UseBulkMethods";
         private const string KEY_UseBurrotronicsV2 = "UseBurrotronicsV2";
@@ -729,6 +771,7 @@ namespace DorleZa.RegistryWrappers
         private const string KEY_UseFreightLegs = "UseFreightLegs";
         private const string KEY_UseFreshPlatformQuality = "UseFreshPlatformQuality";
         private const string KEY_UseFruitPerPackForPaymentSize = "UseFruitPerPackForPaymentSize";
+        private const string KEY_UseGalnoZosDocs = "UseGalnoZosDocs";
         private const string KEY_UseGarnevikAustraliaDocuments = "UseGarnevikAustraliaDocuments";
         private const string KEY_UseGraderMap = "UseGraderMap";
         private const string KEY_UseGrowerJuiceLineProcess = "UseGrowerJuiceLineProcess";
@@ -739,7 +782,9 @@ namespace DorleZa.RegistryWrappers
         private const string KEY_UseICANumber = "UseICANumber";
         private const string KEY_UseIndicativePricing = "UseIndicativePricing";
         private const string KEY_UseInspectionDates = "UseInspectionDates";
+        private const string KEY_UseInwardsReceiptStatus = "UseInwardsReceiptStatus";
         private const string KEY_UseIxvinixDocs = "UseIxvinixDocs";
+        private const string KEY_UseJalsalinDocuments = "UseJalsalinDocuments";
         private const string KEY_UseLabelProductTextForMasterDataSync = "UseLabelProductTextForMasterDataSync";
         private const string KEY_UseLanmeriaDocs = "UseLanmeriaDocs";
         private const string KEY_UseLogisticsInterface = "UseLogisticsInterface";
@@ -755,6 +800,7 @@ namespace DorleZa.RegistryWrappers
         private const string KEY_UseOrangewoodDocuments = "UseOrangewoodDocuments";
         private const string KEY_UseOrderProducts = "UseOrderProducts";
         private const string KEY_UseOrderProductsV2 = "UseOrderProductsV2";
+        private const string KEY_UsePackagingTagsForPalletisation = "UsePackagingTagsForPalletisation";
         private const string KEY_UsePackAlias = "UsePackAlias";
         private const string KEY_UsePackCaching = "UsePackCaching";
         private const string KEY_UsePackStatusFilterOnPalletReport = "UsePackStatusFilterOnPalletReport";
@@ -779,6 +825,7 @@ namespace DorleZa.RegistryWrappers
         private const string KEY_UseProductCodeGenerator = "UseProductCodeGenerator";
         private const string KEY_UseProductFiltersOnReceipt = "UseProductFiltersOnReceipt";
         private const string KEY_UseProfitAndLossReportV2 = "UseProfitAndLossReportV2";
+        private const string KEY_UsePurchaseOrderGroups = "UsePurchaseOrderGroups";
         private const string KEY_UseQueryHintsForPalletReport = "UseQueryHintsForPalletReport";
         private const string KEY_UseQuickReceipts = "UseQuickReceipts";
         private const string KEY_UseRiceDocs = "UseRiceDocs";
@@ -787,6 +834,7 @@ namespace DorleZa.RegistryWrappers
         private const string KEY_UseSelriVelDocuments = "UseSelriVelDocuments";
         private const string KEY_UseSendGrid = "UseSendGrid";
         private const string KEY_UseServiceInvoicing = "UseServiceInvoicing";
+        private const string KEY_UseSouthernPackersDocs = "UseSouthernPackersDocs";
         private const string KEY_UseStoredCosts = "UseStoredCosts";
         private const string KEY_UseSubCustomer = "UseSubCustomer";
         private const string KEY_UseSubVariety = "UseSubVariety";
@@ -798,6 +846,7 @@ namespace DorleZa.RegistryWrappers
         private const string KEY_UseTransitStatus = "UseTransitStatus";
         private const string KEY_UseTranslogixWithFmeFreightExport = "UseTranslogixWithFmeFreightExport";
         private const string KEY_UseVarietyMatching = "UseVarietyMatching";
+        private const string KEY_UseWelvafenDocs = "UseWelvafenDocs";
         private const string KEY_UseWINSCPNoFTPSecure = "UseWINSCPNoFTPSecure";
         private const string KEY_UseWelrevanDocuments = "UseWelrevanDocuments";
         private const string KEY_UseWinSCP = "UseWinSCP";

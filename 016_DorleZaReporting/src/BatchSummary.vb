@@ -90,7 +90,7 @@ Public Class BatchSummary
         ' dropped.
         Dim batchList = (From dr In CType(Me.DataSource, DataTable) Select CInt(dr("BatchId"))).Distinct.ToList
         ' This cast throws unless the caller passes BatchSummaryCriteriaArguments.
-        Dim excludeWriteOffs As Boolean = CType(args, ReportDataFactory.BatchSummaryCriteriaArguments).ExcludeWriteOffs
+        Dim excludeWriteOffs As Boolean = CType(args, DorleZa.BusinessObjects.ReportDataFactory.BatchSummaryCriteriaArguments).ExcludeWriteOffs
         ' Ceiling minus one gives the last chunk index. For example, 4500 batches gives
         ' Ceiling(2.25) - 1 = 2, so three passes of 2000, 2000 and 500. With no batches it gives
         ' -1, the loop never runs, and all three tables stay empty.

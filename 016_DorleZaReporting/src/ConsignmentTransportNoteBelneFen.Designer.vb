@@ -68,4 +68,16 @@ Partial Public Class ConsignmentTransportNoteBelneFen
     Friend WithEvents tbrowFreightCN As DevExpress.XtraReports.UI.XRTableRow
     Friend WithEvents lblFreightCN As DevExpress.XtraReports.UI.XRTableCell
     Friend WithEvents FreightCN As DevExpress.XtraReports.UI.XRTableCell
+
+    Friend WithEvents ReportHeader As DevExpress.XtraReports.UI.ReportHeaderBand
+    Friend WithEvents ReportFooter As DevExpress.XtraReports.UI.ReportFooterBand
+    Friend WithEvents Detail As DevExpress.XtraReports.UI.DetailBand
+
+    ''' <summary>
+    ''' The designer layout is not kept: ReportLayout builds the declared bands and controls.
+    ''' </summary>
+    Private Sub InitializeComponent()
+        ReportLayout.Create(Me)
+    End Sub
+
 End Class

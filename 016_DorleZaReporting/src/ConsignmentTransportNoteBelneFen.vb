@@ -1,6 +1,7 @@
 #If Not CONFIG = "Debug" Then
 Imports Torvovia.Core
 #End If
+Imports DorleZa.Reporting.ReportHelper
 
 Imports System.Drawing.Printing
 Imports Torvovia.Interfaces
@@ -81,7 +82,7 @@ Partial Public Class ConsignmentTransportNoteBelneFen
         'Set number of pallets
         Dim totalPallets As Integer = (From row In CType(Me.DataSource, DataTable)
                                        Select Torvovia.Core.RadExtensions.NzInt(row, "PalletNumber")).Distinct.Count
-        Me.SetLabelText(lblTotalPallets.Name, totalPallets.ToString)
+        ReportHelper.SetLabelText(Me, lblTotalPallets.Name, totalPallets.ToString)
 
         If Registry.AppReg(_sysArgs).UseGarnevikAustraliaDocuments Then SetGarnevikAusDocs(totalPallets)
     End Sub
@@ -142,24 +143,24 @@ Partial Public Class ConsignmentTransportNoteBelneFen
             If currentDespatch.Order.Marketer.Logo IsNot Nothing Then
                 'Set company's logo
                 Dim marketerLogo As Image = ByteArrayToImage(currentDespatch.Order.Marketer.Logo)
-                Me.SetPictureBoxImage(pbCompanyLogo.Name, marketerLogo)
+                ReportHelper.SetPictureBoxImage(Me, pbCompanyLogo.Name, marketerLogo)
             Else
                 Dim appRegistry As AppRegistryWraper = Registry.AppReg(_sysArgs)
-                Me.SetPictureBoxImage(pbCompanyLogo.Name, Nothing)
+                ReportHelper.SetPictureBoxImage(Me, pbCompanyLogo.Name, Nothing)
                 appRegistry = Nothing
             End If
         ElseIf currentDespatch.SourceFacility.UseDetailsForDocs Then
             If currentDespatch.SourceFacility.Logo IsNot Nothing Then
                 'Set company's logo
                 Dim marketerLogo As Image = ByteArrayToImage(currentDespatch.SourceFacility.Logo)
-                Me.SetPictureBoxImage(pbCompanyLogo.Name, marketerLogo)
+                ReportHelper.SetPictureBoxImage(Me, pbCompanyLogo.Name, marketerLogo)
             Else
-                Me.SetPictureBoxImage(pbCompanyLogo.Name, Nothing)
+                ReportHelper.SetPictureBoxImage(Me, pbCompanyLogo.Name, Nothing)
             End If
         Else
             'Set company's logo
             Dim appRegistry As AppRegistryWraper = Registry.AppReg(_sysArgs)
-            Me.SetPictureBoxImage(pbCompanyLogo.Name, appRegistry.CompanyLogo)
+            ReportHelper.SetPictureBoxImage(Me, pbCompanyLogo.Name, appRegistry.CompanyLogo)
             appRegistry = Nothing
         End If
         ReportHelper.SetMarketerDetails(_sysArgs, CType(Me, XtraReport), selectedMarketer)
@@ -197,9 +198,9 @@ Partial Public Class ConsignmentTransportNoteBelneFen
         End If
         AddressLine3 = GetAddressLine(AddressBuilder)
 
-        Me.SetLabelText(lblDestinationAddress1.Name, AddressLine1)
-        Me.SetLabelText(lblDestinationAddress2.Name, AddressLine2)
-        Me.SetLabelText(lblDestinationAddress3.Name, AddressLine3)
+        ReportHelper.SetLabelText(Me, lblDestinationAddress1.Name, AddressLine1)
+        ReportHelper.SetLabelText(Me, lblDestinationAddress2.Name, AddressLine2)
+        ReportHelper.SetLabelText(Me, lblDestinationAddress3.Name, AddressLine3)
     End Sub
 
     Private Sub SetSourceAddressDetails()
@@ -229,9 +230,9 @@ Partial Public Class ConsignmentTransportNoteBelneFen
         End If
         AddressLine3 = GetAddressLine(AddressBuilder)
 
-        Me.SetLabelText(lblSourceAddress1.Name, AddressLine1)
-        Me.SetLabelText(lblSourceAddress2.Name, AddressLine2)
-        Me.SetLabelText(lblSourceAddress3.Name, AddressLine3)
+        ReportHelper.SetLabelText(Me, lblSourceAddress1.Name, AddressLine1)
+        ReportHelper.SetLabelText(Me, lblSourceAddress2.Name, AddressLine2)
+        ReportHelper.SetLabelText(Me, lblSourceAddress3.Name, AddressLine3)
     End Sub
 
     ''' <summary>
@@ -254,11 +255,11 @@ Partial Public Class ConsignmentTransportNoteBelneFen
 
         ' Both values must be positive. Otherwise the freight and GST cells are left untouched.
         If freightCharges > 0 And gstRateValue > 0 Then
-            Me.SetLabelText(lblFreightCharges.Name, freightCharges.ToString())
+            ReportHelper.SetLabelText(Me, lblFreightCharges.Name, freightCharges.ToString())
             ' For example, 250.00 freight at a 10 rate gives 25.00. Math.Round with two digits
             ' rounds midpoints to even, so 0.125 becomes 0.12.
             Dim GSTCharges As Decimal = Math.Round(freightCharges * (gstRateValue / 100), 2)
-            Me.SetLabelText(lblGST.Name, GSTCharges.ToString())
+            ReportHelper.SetLabelText(Me, lblGST.Name, GSTCharges.ToString())
         End If
     End Sub
 

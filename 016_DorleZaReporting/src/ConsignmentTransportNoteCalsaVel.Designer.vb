@@ -70,4 +70,13 @@ Partial Class ConsignmentTransportNoteCalsaVel
     Friend WithEvents lblDestinationAddress3 As DevExpress.XtraReports.UI.XRTableCell
     Friend WithEvents XrTable9 As DevExpress.XtraReports.UI.XRTable
     Friend WithEvents XrTableRow27 As DevExpress.XtraReports.UI.XRTableRow
+
+
+    ''' <summary>
+    ''' The designer layout is not kept: ReportLayout builds the declared bands and controls.
+    ''' </summary>
+    Private Sub InitializeComponent()
+        ReportLayout.Create(Me)
+    End Sub
+
 End Class

@@ -15,7 +15,7 @@
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ContractPackingInvoiceReport))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New ReportResources(GetType(ContractPackingInvoiceReport))
         Me.Detail = New DevExpress.XtraReports.UI.DetailBand()
         Me.XrLabel23 = New DevExpress.XtraReports.UI.XRLabel()
         Me.XrLabel25 = New DevExpress.XtraReports.UI.XRLabel()

@@ -1,3 +1,4 @@
+Imports DorleZa.Reporting.ReportHelper
 Imports Microsoft.VisualBasic.CompilerServices
 Imports System.Drawing.Printing
 Imports DevExpress.XtraReports.UI

@@ -128,7 +128,7 @@ Partial Class DebitNoteReport
         Dim PalletQuantity As DevExpress.DataAccess.Sql.ColumnExpression = New DevExpress.DataAccess.Sql.ColumnExpression()
         Dim Column49 As DevExpress.DataAccess.Sql.Column = New DevExpress.DataAccess.Sql.Column()
         Dim OrderLineID As DevExpress.DataAccess.Sql.ColumnExpression = New DevExpress.DataAccess.Sql.ColumnExpression()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(DebitNoteReport))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New ReportResources(GetType(DebitNoteReport))
         Me.Detail = New DevExpress.XtraReports.UI.DetailBand()
         Me.XrTable5 = New DevExpress.XtraReports.UI.XRTable()
         Me.XrTableRow18 = New DevExpress.XtraReports.UI.XRTableRow()

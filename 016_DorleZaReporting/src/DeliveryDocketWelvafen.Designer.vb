@@ -70,4 +70,13 @@ Partial Class DeliveryDocketWelvafen
     Friend WithEvents lblnone1 As DevExpress.XtraReports.UI.XRTableCell
     Friend WithEvents XrTableRow27 As DevExpress.XtraReports.UI.XRTableRow
     Friend WithEvents lblnone2 As DevExpress.XtraReports.UI.XRTableCell
+
+
+    ''' <summary>
+    ''' The designer layout is not kept: ReportLayout builds the declared bands and controls.
+    ''' </summary>
+    Private Sub InitializeComponent()
+        ReportLayout.Create(Me)
+    End Sub
+
 End Class

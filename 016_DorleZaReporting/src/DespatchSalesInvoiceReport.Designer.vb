@@ -180,7 +180,7 @@ Partial Class DespatchSalesInvoiceReport
       Dim ColumnExpression83 As DevExpress.DataAccess.Sql.ColumnExpression = New DevExpress.DataAccess.Sql.ColumnExpression()
       Dim Column84 As DevExpress.DataAccess.Sql.Column = New DevExpress.DataAccess.Sql.Column()
       Dim ColumnExpression84 As DevExpress.DataAccess.Sql.ColumnExpression = New DevExpress.DataAccess.Sql.ColumnExpression()
-      Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(DespatchSalesInvoiceReport))
+      Dim resources As System.ComponentModel.ComponentResourceManager = New ReportResources(GetType(DespatchSalesInvoiceReport))
       Me.Detail = New DevExpress.XtraReports.UI.DetailBand()
       Me.TopMargin = New DevExpress.XtraReports.UI.TopMarginBand()
       Me.BottomMargin = New DevExpress.XtraReports.UI.BottomMarginBand()

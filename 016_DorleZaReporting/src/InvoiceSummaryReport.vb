@@ -1,5 +1,6 @@
 Imports DorleZa.BusinessObjects
 Imports DorleZa.Interfaces
+Imports GSTModes = DorleZa.BusinessObjects.GSTModeHelper.GSTMode
 Imports Torvovia.Interfaces
 Imports Torvovia.Reporting
 Imports DevExpress.Utils

@@ -202,11 +202,11 @@ Public Class LabelGenerator
             printProof.DataMember = String.Empty
             printProof.DataSourceSchema = String.Empty
             Dim dt As New DataTable
-            dt.Columns.Add(New Data.DataColumn("PackNumber", GetType(String)))
-            dt.Columns.Add(New Data.DataColumn("PickerCode", GetType(String)))
-            dt.Columns.Add(New Data.DataColumn("PickerFirstName", GetType(String)))
-            dt.Columns.Add(New Data.DataColumn("PickerLastName", GetType(String)))
-            dt.Columns.Add(New Data.DataColumn("PickerPayrollCode", GetType(String)))
+            dt.Columns.Add(New DataColumn("PackNumber", GetType(String)))
+            dt.Columns.Add(New DataColumn("PickerCode", GetType(String)))
+            dt.Columns.Add(New DataColumn("PickerFirstName", GetType(String)))
+            dt.Columns.Add(New DataColumn("PickerLastName", GetType(String)))
+            dt.Columns.Add(New DataColumn("PickerPayrollCode", GetType(String)))
             For Each labelData In packNumbers
                 Dim currentDataRow As DataRow = dt.NewRow
                 currentDataRow(0) = labelData(0)
@@ -364,6 +364,54 @@ Public Class LabelGenerator
 #End Region
 
 #Region "PrintPalletCardsAsync"
+    ''' <summary>
+    ''' The worker of PrintPalletCards. The card format and the copies default to the registry's for
+    ''' the card type and the printer to the one mapped to the format; the cards of all pallets are
+    ''' printed (or previewed) as one job and the job is recorded. Errors are logged and shown, as in
+    ''' PrintPalletCardsWithDetailForReceiptAsync. The card layouts take no pack job, weight or
+    ''' palletisation quantity.
+    ''' </summary>
+    Public Overridable Sub PrintPalletCardsAsync(palletIds As IEnumerable(Of Integer), type As PalletCardType, preview As Boolean, numCards As Integer, printer As Printer, palletCardFormatId As Integer, userId As Integer, packJobId As Integer, weight As Decimal, palletisationQtyToPrint As Integer)
+        Try
+            Dim cardFormatId As Integer = palletCardFormatId
+            With Registry.AppReg(_sysArgs)
+                Select Case type
+                    Case PalletCardType.Full
+                        If cardFormatId = 0 Then cardFormatId = .DefaultFullPalletCardFormat
+                        If numCards = 0 Then numCards = .FullPalletCardQtyToPrint
+                    Case PalletCardType.SSCC
+                        If cardFormatId = 0 Then cardFormatId = .DefaultSSCCPalletCardFormat
+                        If numCards = 0 Then numCards = .SsccPalletCardQtyToPrint
+                    Case PalletCardType.Temp
+                        If cardFormatId = 0 Then cardFormatId = .DefaultTempPalletCardFormat
+                        If numCards = 0 Then numCards = .TempPalletCardQtyToPrint
+                    Case PalletCardType.Inwards
+                        If cardFormatId = 0 Then cardFormatId = .DefaultInwardsPalletCardFormat
+                        If numCards = 0 Then numCards = .InwardsPalletCardQtyToPrint
+                End Select
+            End With
+            If printer Is Nothing Then printer = SelectPalletCardPrinter(cardFormatId, userId)
+
+            Dim report As New DevExpress.XtraReports.UI.XtraReport
+            For Each palletId In palletIds
+                report.Pages.AddRange(GetPalletReport(palletId, type, _sysArgs, cardFormatId, numCards).Pages)
+            Next
+            If preview Then
+                Using tool As New ReportPrintTool(report)
+                    tool.ShowPreviewDialog()
+                End Using
+            Else
+                PrintReport(_sysArgs, report, printer)
+            End If
+
+            Dim printJobResult = PalletCardCreated(_sysArgs, type, cardFormatId, printer.ID, printer.NetworkShare, palletIds.ToList)
+            printJobResult.ThrowIfError($"Error creating print job transaction: {printJobResult.ErrorMessage}")
+        Catch ex As Exception
+            _sysArgs.LogError(ex)
+            _sysArgs.ShowErr(Nothing, ex.Message)
+        End Try
+    End Sub
+
     ''' <summary>
     ''' numCards is the number of copies per pallet. A value of 0 or less adds no pages. A
     ''' format ID of 0 or less throws, naming the card type.
@@ -1092,7 +1140,7 @@ Public Class LabelGenerator
     ''' print job records.
     ''' </summary>
     Private Shared Function PalletCardCreated(sysArgs As ISystemArguments, palletCardTypeId As Integer, palletCardFormatId As Integer, printerId As Integer, networkShare As String, palletIds As List(Of Integer)) As IMethodResult
-        Return Util.WrapActionInTransaction(sysArgs, Function(tx) New PrintJobTransactionHelper(sysArgs, tx).CreatePrintJobTransaction(palletCardTypeId, palletCardFormatId, printerId, networkShare, palletIds.ToList), False)
+        Return Torvovia.Core.Util.WrapActionInTransaction(sysArgs, Function(tx) New PrintJobTransactionHelper(sysArgs, tx).CreatePrintJobTransaction(palletCardTypeId, palletCardFormatId, printerId, networkShare, palletIds.ToList), False)
     End Function
 
 End Class

@@ -71,7 +71,7 @@ Partial Public Class ObneTiaConsignmentNote
     Private Sub ConsignmentTransportNote_BeforePrint(sender As Object, e As System.Drawing.Printing.PrintEventArgs) Handles Me.BeforePrint
 
         ' DataSource must be a DataTable here, or the cast throws.
-        Dim tbl As System.Data.EnumerableRowCollection(Of Data.DataRow) = CType(Me.DataSource, System.Data.DataTable).AsEnumerable
+        Dim tbl As System.Data.EnumerableRowCollection(Of DataRow) = CType(Me.DataSource, System.Data.DataTable).AsEnumerable
         ' Rows that share a PalletNumber count once, so rows with pallets 5, 5 and 7 give a total
         ' of 2.
         Dim total As Integer = tbl.Select(Function(row) row.NzInt("PalletNumber")).Distinct.Count

@@ -2,6 +2,7 @@ Imports DevExpress.XtraReports.UI
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
 Imports DorleZa.BusinessObjects
+Imports FormatTypes = DorleZa.BusinessObjects.PackoutReportFormat.PackoutReportFormatIndex
 
 Public Class PackRunReportHelper
     'Function to create a packrun report, ideally we put as much common functionality 
@@ -221,7 +222,7 @@ Public Class PackRunReportHelper
                     'Grower packout report
                     Dim r As New DorleZa.Reporting.GrowerPackoutReport(mSysArgs, "Interim Packout Report")
 
-                    Dim ca As New ReportDataFactory.PackrunReportCriteriaArguments
+                    Dim ca As New DorleZa.BusinessObjects.ReportDataFactory.PackrunReportCriteriaArguments
                     With ca
                         ' Criteria are keyed by comparison operator; direct supply is forced to
                         ' Yes.
@@ -230,7 +231,7 @@ Public Class PackRunReportHelper
                         .ShowDirectSupply("=") = Torvovia.Core.Data.YesNoAnyState.Yes
                     End With
 
-                    r.DataSource = ReportDataFactory.GetPackrunReportDataSource(mSysArgs, ca)
+                    r.DataSource = DorleZa.BusinessObjects.ReportDataFactory.GetPackrunReportDataSource(mSysArgs, ca)
 
                     packoutReport = r
 

@@ -187,7 +187,7 @@ Partial Public Class PackingStationConsignmentNote
     Private Sub SetFreightCharges()
         Dim freightCost As Decimal = GetCurrentColumnValue("TransportCost")
         'Applicable GST rate
-        Dim gstRate As Decimal = GSTRate.GetGSTRate(GetCurrentColumnValue("DespatchDate"), _sysArgs)
+        Dim gstRate As Decimal = BusinessObjects.GSTRate.GetGSTRate(GetCurrentColumnValue("DespatchDate"), _sysArgs)
         ' Freight and GST are filled only when both the cost and the rate are above zero;
         ' otherwise both labels keep their designer text.
         If freightCost > 0 And gstRate > 0 Then

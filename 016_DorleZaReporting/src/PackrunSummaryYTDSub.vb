@@ -51,6 +51,14 @@ Partial Public Class PackrunSummaryYTDSub
         _packrunIds = New List(Of Integer) From {packrunId}
     End Sub
 
+    ''' <summary>
+    ''' The caller binds the year-to-date rows as DataSource; where it has not, the report prints
+    ''' the rows it was handed.
+    ''' </summary>
+    Private Sub PackrunSummaryYTDSub_BeforePrint(sender As Object, e As PrintEventArgs) Handles Me.BeforePrint
+        If Me.DataSource Is Nothing Then Me.DataSource = _ytdData
+    End Sub
+
     Private Sub GroupHeader1_BeforePrint(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles GroupHeader1.BeforePrint
         Dim lGradeCode As String = ""
         Dim lPlantingCode As String = ""

@@ -1,5 +1,6 @@
 Imports System.Drawing.Printing
 Imports DorleZa.BusinessObjects
+Imports Torvovia.Core
 
 Partial Public Class PackrunSummaryYTDSubVelralin
     Inherits DevExpress.XtraReports.UI.XtraReport

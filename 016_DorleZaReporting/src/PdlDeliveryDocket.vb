@@ -102,7 +102,7 @@ Public Class PdlDeliveryDocket
         If (O.OpenRecord(DespatchID).Result = IMethodResult.MethodResultStatus.SuccessWithResult AndAlso O.Order.MarketerId > 0) Then
             M = O.Order.Marketer
         End If
-        Torvovia.Reporting.ReportHelper.SetMarketerDetails(mSysArgs, Me, M)
+        ReportHelper.SetMarketerDetails(mSysArgs, Me, M)
     End Sub
 
     Private Sub ReportFooter_BeforePrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles ReportFooter.BeforePrint

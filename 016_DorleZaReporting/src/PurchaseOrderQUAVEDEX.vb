@@ -56,7 +56,7 @@ Partial Public Class PurchaseOrderQUAVEDEX
          ' A row is skipped only when the mode is not AllChargesGstFree and the row is not GST
          ' applicable.
          If Not (gstMode <> GSTModeHelper.GSTMode.AllChargesGstFree AndAlso Not sd("GSTApplicable")) Then
-            Dim gstRate As Decimal = GSTRate.GetGSTRate(_invoiceDate, _sysArgs)
+            Dim gstRate As Decimal = BusinessObjects.GSTRate.GetGSTRate(_invoiceDate, _sysArgs)
             Dim gstVal As Decimal
             If gstRate > 0 Then
                ' For example, a Total of 200 at a rate of 10 gives a Gst of 20.

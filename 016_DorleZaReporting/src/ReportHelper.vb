@@ -218,11 +218,11 @@ Public Class ReportHelper
 
         Dim report As New PalletTag(sysArgs)
 
-        Dim args As New ReportDataFactory.DeliveryDocketCriteriaArguments
+        Dim args As New DorleZa.BusinessObjects.ReportDataFactory.DeliveryDocketCriteriaArguments
         args.DespatchId = dispatchId
         ' Only allocated lines are printed as pallet tags.
         args.FilterParameters.Add(New FilterParameter("IsAllocated", True))
-        report.DataSource = ReportDataFactory.GetDeliveryDocketDataSource(sysArgs, args)
+        report.DataSource = DorleZa.BusinessObjects.ReportDataFactory.GetDeliveryDocketDataSource(sysArgs, args)
         report.DataMember = String.Empty
 
 
@@ -321,7 +321,7 @@ Public Class ReportHelper
     End Function
 
     'Generate the Consignment Note report for the given despatch
-    Public Shared Function CreateConsignmentNoteReport(sysArgs As Torvovia.Interfaces.ISystemArguments, dispatchId As Integer, allocatedData As Boolean) As XtraReport
+    Public Shared Function CreateConsignmentNoteReport(sysArgs As Torvovia.Interfaces.ISystemArguments, dispatchId As Integer, Optional allocatedData As Boolean = False) As XtraReport
         Dim report As XtraReport
         Dim consignmentNoteType As String = ""
         Dim args As FilterArguments
@@ -354,21 +354,21 @@ Public Class ReportHelper
         End Try
 
         If useDollarPackingStationDocuments Then
-            args = New ReportDataFactory.ConsignmentNoteCriteriaArguments
-            CType(args, ReportDataFactory.ConsignmentNoteCriteriaArguments).DespatchId = dispatchId
+            args = New DorleZa.BusinessObjects.ReportDataFactory.ConsignmentNoteCriteriaArguments
+            CType(args, DorleZa.BusinessObjects.ReportDataFactory.ConsignmentNoteCriteriaArguments).DespatchId = dispatchId
             report = New PackingStationConsignmentNote(sysArgs)
         Else
             ' args is held as the base FilterArguments so that both criteria types can share the
             ' IsAllocated filter step below.
-            args = New ReportDataFactory.DeliveryDocketCriteriaArguments
-            CType(args, ReportDataFactory.DeliveryDocketCriteriaArguments).DespatchId = dispatchId
+            args = New DorleZa.BusinessObjects.ReportDataFactory.DeliveryDocketCriteriaArguments
+            CType(args, DorleZa.BusinessObjects.ReportDataFactory.DeliveryDocketCriteriaArguments).DespatchId = dispatchId
 
             ' The first matching flag wins, so with several layout flags set the earlier branch
             ' decides. The packing station flag above outranks all of them.
             If obneTia Then
-                report = New ConsignmentNote.ObneTiaConsignmentNote(sysArgs, dispatchId)
+                report = New ObneTiaConsignmentNote(sysArgs, dispatchId)
             ElseIf useFCDocs Or useAvoDocs Then
-                report = New ConsignmentNote.ConsignmentTransportNoteCalsaVel(sysArgs, dispatchId)
+                report = New ConsignmentTransportNoteCalsaVel(sysArgs, dispatchId)
             ElseIf useSelriVelDocs Then
                 report = New SelriVelConsignmentNote(sysArgs, dispatchId)
             ElseIf usePridaRoDocs Then
@@ -404,15 +404,15 @@ Public Class ReportHelper
             ' consignment note data, the DalvaTro, SelroLia and Jalsalin layouts read export docket
             ' data, and all others read delivery docket data.
             If useDollarPackingStationDocuments Then
-                .DataSource = ReportDataFactory.GetConsignmentNoteDataSource(sysArgs, args)
+                .DataSource = DorleZa.BusinessObjects.ReportDataFactory.GetConsignmentNoteDataSource(sysArgs, args)
             ElseIf useDalvatroDocs Or selroLiaDocs Or useJalsalinDocs Then
                 If allocatedData Then
-                    .DataSource = ReportDataFactory.GetExportDeliveryDocketDataSource(sysArgs, args)
+                    .DataSource = DorleZa.BusinessObjects.ReportDataFactory.GetExportDeliveryDocketDataSource(sysArgs, args)
                 Else
-                    .DataSource = ReportDataFactory.GetExportDeliveryDocketDataSource(sysArgs, args)
+                    .DataSource = DorleZa.BusinessObjects.ReportDataFactory.GetExportDeliveryDocketDataSource(sysArgs, args)
                 End If
             Else
-                .DataSource = ReportDataFactory.GetDeliveryDocketDataSource(sysArgs, args)
+                .DataSource = DorleZa.BusinessObjects.ReportDataFactory.GetDeliveryDocketDataSource(sysArgs, args)
             End If
         End With
 
@@ -438,8 +438,8 @@ Public Class ReportHelper
         Dim useGalnoZoDocs As Boolean = appreg.UseGalnoZosDocs
         Dim isWelvafen As Boolean = appreg.UseWelvafenDocs
 
-        Dim args As FilterArguments = New ReportDataFactory.DeliveryDocketCriteriaArguments
-        CType(args, ReportDataFactory.DeliveryDocketCriteriaArguments).DespatchId = dispatchId
+        Dim args As FilterArguments = New DorleZa.BusinessObjects.ReportDataFactory.DeliveryDocketCriteriaArguments
+        CType(args, DorleZa.BusinessObjects.ReportDataFactory.DeliveryDocketCriteriaArguments).DespatchId = dispatchId
 
         ' The same first-match-wins rule applies as for the domestic note. Every export layout
         ' reads the export delivery docket data source.
@@ -467,7 +467,7 @@ Public Class ReportHelper
         With report
             .DataMember = ""
             .DataAdapter = Nothing
-            .DataSource = ReportDataFactory.GetExportDeliveryDocketDataSource(sysArgs, args)
+            .DataSource = DorleZa.BusinessObjects.ReportDataFactory.GetExportDeliveryDocketDataSource(sysArgs, args)
         End With
 
 
@@ -842,12 +842,12 @@ Public Class ReportHelper
 
 
     'Generate the Sales Invoice report for the given despatch
-    Public Shared Function CreateSalesInvoiceReport(sysArgs As Torvovia.Interfaces.ISystemArguments, despatch As Despatch, ByRef packingSlipReport As XtraReport, Optional InvoiceFormatId As Integer = -1, Optional includeCredits As Boolean = False) As XtraReport
+    Public Shared Function CreateSalesInvoiceReport(sysArgs As Torvovia.Interfaces.ISystemArguments, despatch As Despatch, Optional ByRef packingSlipReport As XtraReport = Nothing, Optional InvoiceFormatId As Integer = -1, Optional includeCredits As Boolean = False) As XtraReport
 
         ' Layout precedence is packing station, letterhead, Dorrotia NA, rice, Dalrovel, then
         ' standard. The letterhead, rice and Dalrovel branches return early and skip the format
         ' override, the packaging merge and the GST step below.
-        Dim args As New ReportDataFactory.DespatchSalesInvoiceCriteriaArguments
+        Dim args As New DorleZa.BusinessObjects.ReportDataFactory.DespatchSalesInvoiceCriteriaArguments
         args.DespatchId = despatch.ID
 
         Dim report As XtraReport
@@ -886,7 +886,7 @@ Public Class ReportHelper
                 newArgs.DespatchId = despatch.ID
                 Dim riceArgs As vw_RiceSalesInvoice.FilterArguments = newArgs
                 dtDespatchInvoice = New vw_RiceSalesInvoice(sysArgs, Nothing).ListAsDataTable(riceArgs)
-                dtDispatchPalletSummary = New DespatchPalletSummary(sysArgs).GetSummaryWithCostByDespatchId(despatch.ID)
+                dtDispatchPalletSummary = New BusinessObjects.DespatchPalletSummary(sysArgs).GetSummaryWithCostByDespatchId(despatch.ID)
                 Dim applyPackagingCost As Boolean = despatch.Order.Customer.PackagingChargesApplicable
 
                 ' Each pallet-type summary becomes an extra invoice line cloned from the first
@@ -955,7 +955,7 @@ Public Class ReportHelper
         ' source. A despatch not yet exported reads the invoice packs view filtered by despatch id
         ' alone.
         If despatch.Exported Then
-            dtDespatchInvoice = ReportDataFactory.GetDespatchSalesInvoiceDataSource(sysArgs, args)
+            dtDespatchInvoice = DorleZa.BusinessObjects.ReportDataFactory.GetDespatchSalesInvoiceDataSource(sysArgs, args)
         Else
             Dim newArgs As New vw_DespatchInvoicePacks.FilterArguments()
             newArgs.DespatchId = despatch.ID
@@ -1081,7 +1081,7 @@ Public Class ReportHelper
         ' despatch's header details.
         Dim despatchs As New List(Of Despatch)
         Dim dtDespatchInvoice As New DataTable
-        Dim args As New ReportDataFactory.DespatchSalesInvoiceCriteriaArguments
+        Dim args As New DorleZa.BusinessObjects.ReportDataFactory.DespatchSalesInvoiceCriteriaArguments
         Dim packagingUsageEnabled As Boolean = Registry.AppReg(sysArgs).UsePackagingUsage
 
 
@@ -1115,7 +1115,7 @@ Public Class ReportHelper
                 report = New DespatchSalesInvoiceReport(sysArgs, primaryDespatchId)
         End Select
 
-        dtDespatchInvoice = ReportDataFactory.GetDespatchSalesInvoiceDataSource(sysArgs, args)
+        dtDespatchInvoice = DorleZa.BusinessObjects.ReportDataFactory.GetDespatchSalesInvoiceDataSource(sysArgs, args)
 
         'Get packaging/pallet stuff
         If packagingUsageEnabled Then
@@ -1214,7 +1214,7 @@ Public Class ReportHelper
     'Generate the Delivery Note report for the given despatch
     Public Shared Function CreateDeliveryDocket(sysArgs As Torvovia.Interfaces.ISystemArguments, despatchId As Integer) As XtraReport
         Dim report As XtraReport
-        Dim args As New ReportDataFactory.DeliveryDocketCriteriaArguments
+        Dim args As New DorleZa.BusinessObjects.ReportDataFactory.DeliveryDocketCriteriaArguments
         args.DespatchId = despatchId
 
 
@@ -1264,7 +1264,7 @@ Public Class ReportHelper
             With report
                 .DataMember = ""
                 .DataAdapter = Nothing
-                .DataSource = ReportDataFactory.GetDeliveryDocketDataSource(sysArgs, args)
+                .DataSource = DorleZa.BusinessObjects.ReportDataFactory.GetDeliveryDocketDataSource(sysArgs, args)
             End With
 
             Return report
@@ -1273,7 +1273,7 @@ Public Class ReportHelper
 
     Public Shared Function CreateDeliveryDockets(sysArgs As Torvovia.Interfaces.ISystemArguments, despatchIds As List(Of Integer)) As XtraReport
         Dim report As XtraReport
-        Dim args As New ReportDataFactory.DeliveryDocketCriteriaArguments ' Filter arguments for datasource
+        Dim args As New DorleZa.BusinessObjects.ReportDataFactory.DeliveryDocketCriteriaArguments ' Filter arguments for datasource
         ' despatchIds must hold at least one id. Most layouts below and the transfer check read
         ' despatchIds(0), while the data source filters on every id.
         args.DespatchIds = despatchIds.Select(Function(x) CType(x, Object)).ToList()
@@ -1330,7 +1330,7 @@ Public Class ReportHelper
             With report
                 .DataMember = ""
                 .DataAdapter = Nothing
-                .DataSource = ReportDataFactory.GetDeliveryDocketDataSource(sysArgs, args)
+                .DataSource = DorleZa.BusinessObjects.ReportDataFactory.GetDeliveryDocketDataSource(sysArgs, args)
             End With
 
             Return report
@@ -1364,7 +1364,7 @@ Public Class ReportHelper
     Public Shared Function CreatePrimaryDeliveryDocketDataSource(sysArgs As Torvovia.Interfaces.ISystemArguments, despatchId As Integer, ByRef primaryDespatchId As Integer) As DataTable
 
         Dim dtDeliveryDocket As New DataTable
-        Dim args As New ReportDataFactory.DeliveryDocketCriteriaArguments
+        Dim args As New DorleZa.BusinessObjects.ReportDataFactory.DeliveryDocketCriteriaArguments
 
         If Registry.AppReg(sysArgs).UsePrimaryDespatch Then
             Dim despatchs As New List(Of Despatch)
@@ -1388,14 +1388,14 @@ Public Class ReportHelper
                     primaryDespatchId = despatchs(0).ID
                 End If
                 args.OrderId = despatch.OrderId
-                dtDeliveryDocket = ReportDataFactory.GetPrimaryDeliveryDocketDataSource(sysArgs, Nothing, args)
+                dtDeliveryDocket = DorleZa.BusinessObjects.ReportDataFactory.GetPrimaryDeliveryDocketDataSource(sysArgs, Nothing, args)
             Else
                 args.DespatchId = despatchId
-                dtDeliveryDocket = ReportDataFactory.GetDeliveryDocketDataSource(sysArgs, args)
+                dtDeliveryDocket = DorleZa.BusinessObjects.ReportDataFactory.GetDeliveryDocketDataSource(sysArgs, args)
             End If
         Else
             args.DespatchId = despatchId
-            dtDeliveryDocket = ReportDataFactory.GetDeliveryDocketDataSource(sysArgs, args)
+            dtDeliveryDocket = DorleZa.BusinessObjects.ReportDataFactory.GetDeliveryDocketDataSource(sysArgs, args)
         End If
 
         Return dtDeliveryDocket
@@ -1440,7 +1440,7 @@ Public Class ReportHelper
         Dim report As New OrderSummaryReport(sysArgs, "Order Report")
 
         'Setup arguments
-        Dim args As New ReportDataFactory.OrderSummaryReportCriteriaArguments
+        Dim args As New DorleZa.BusinessObjects.ReportDataFactory.OrderSummaryReportCriteriaArguments
 
         args.OrderId = orderId
         args.FromOrderDate = Torvovia.Interfaces.Constants.EmptyDateValue
@@ -1453,7 +1453,7 @@ Public Class ReportHelper
         With report
             .DataMember = ""
             .DataAdapter = Nothing
-            .DataSource = ReportDataFactory.GetOrderSummaryReportDataSource(sysArgs, args)
+            .DataSource = DorleZa.BusinessObjects.ReportDataFactory.GetOrderSummaryReportDataSource(sysArgs, args)
         End With
 
         Return report
@@ -1517,8 +1517,8 @@ Public Class ReportHelper
         Dim useBrasaZaquashDocuments As Boolean = appReg.UseBrasaZaquashDocuments
         Dim useGalnoZosDocuments As Boolean = appReg.UseGalnoZosDocs
         Dim args As FilterArguments
-        args = New ReportDataFactory.DeliveryDocketCriteriaArguments
-        CType(args, ReportDataFactory.DeliveryDocketCriteriaArguments).OrderId = orderId
+        args = New DorleZa.BusinessObjects.ReportDataFactory.DeliveryDocketCriteriaArguments
+        CType(args, DorleZa.BusinessObjects.ReportDataFactory.DeliveryDocketCriteriaArguments).OrderId = orderId
 
         If useDorrotiaOnionsDocuments OrElse useGalnoZosDocuments Then
             report = New OrderShipmentSummary(sysArgs)
@@ -1530,7 +1530,7 @@ Public Class ReportHelper
         End If
         report.DataMember = ""
         report.DataAdapter = Nothing
-        report.DataSource = ReportDataFactory.GetExportDeliveryDocketDataSource(sysArgs, args)
+        report.DataSource = DorleZa.BusinessObjects.ReportDataFactory.GetExportDeliveryDocketDataSource(sysArgs, args)
 
         Return report
     End Function
@@ -1694,7 +1694,7 @@ Public Class ReportHelper
         Dim report As New OrderConfirmationReport(sysArgs, "Order Confirmation")
 
         'Setup arguments
-        Dim args As New ReportDataFactory.OrderConfirmationCriteriaArguments
+        Dim args As New DorleZa.BusinessObjects.ReportDataFactory.OrderConfirmationCriteriaArguments
 
         args.OrderId = orderId
         args.DespatchId = despatchId
@@ -1703,7 +1703,7 @@ Public Class ReportHelper
         With report
             .DataMember = ""
             .DataAdapter = Nothing
-            .DataSource = ReportDataFactory.GetOrderConfirmationDataSource(sysArgs, args)
+            .DataSource = DorleZa.BusinessObjects.ReportDataFactory.GetOrderConfirmationDataSource(sysArgs, args)
         End With
 
 

@@ -22,7 +22,7 @@ Partial Class ReworkRunReport
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ReworkRunReport))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New ReportResources(GetType(ReworkRunReport))
         Detail = New DevExpress.XtraReports.UI.DetailBand()
         TopMargin = New DevExpress.XtraReports.UI.TopMarginBand()
         BottomMargin = New DevExpress.XtraReports.UI.BottomMarginBand()

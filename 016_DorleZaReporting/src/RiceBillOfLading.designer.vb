@@ -74,4 +74,37 @@ Partial Public Class RiceBillOfLading
     Friend WithEvents lblOrgEmail As DevExpress.XtraReports.UI.XRTableCell
     Friend WithEvents SqlDataSource1 As DevExpress.DataAccess.Sql.SqlDataSource
 
+    Friend WithEvents GroupFooter2 As DevExpress.XtraReports.UI.GroupFooterBand
+    Friend WithEvents ReportFooter As DevExpress.XtraReports.UI.ReportFooterBand
+    Friend WithEvents GroupHeader2 As DevExpress.XtraReports.UI.GroupHeaderBand
+    Friend WithEvents XrCellPoHead As DevExpress.XtraReports.UI.XRTableCell
+    Friend WithEvents XrSubreport1 As DevExpress.XtraReports.UI.XRSubreport
+    Friend WithEvents XrTable9 As DevExpress.XtraReports.UI.XRTable
+    Friend WithEvents XrTableLine As DevExpress.XtraReports.UI.XRTable
+    Friend WithEvents XrTablePalletHeaders As DevExpress.XtraReports.UI.XRTable
+    Friend WithEvents XrTableTotals As DevExpress.XtraReports.UI.XRTable
+    Friend WithEvents lblAppointment As DevExpress.XtraReports.UI.XRLabel
+    Friend WithEvents lblBillToAddress As DevExpress.XtraReports.UI.XRLabel
+    Friend WithEvents lblMaxTemp As DevExpress.XtraReports.UI.XRLabel
+    Friend WithEvents lblMinTemp As DevExpress.XtraReports.UI.XRLabel
+    Friend WithEvents lblQuantity As DevExpress.XtraReports.UI.XRLabel
+    Friend WithEvents lblRequiredDate As DevExpress.XtraReports.UI.XRLabel
+    Friend WithEvents lblWeight As DevExpress.XtraReports.UI.XRLabel
+    Friend WithEvents lblWeightTitle As DevExpress.XtraReports.UI.XRLabel
+    Friend WithEvents xrRowSealNumber As DevExpress.XtraReports.UI.XRTableRow
+    Friend WithEvents xrRowShipPO As DevExpress.XtraReports.UI.XRTableRow
+    Friend WithEvents xrRowSolicitationItem As DevExpress.XtraReports.UI.XRTableRow
+    Friend WithEvents xrRowTempRecorder As DevExpress.XtraReports.UI.XRTableRow
+    Friend WithEvents xrRowUsdaCertNumber As DevExpress.XtraReports.UI.XRTableRow
+    Friend WithEvents xrRowUsdaSealNumber As DevExpress.XtraReports.UI.XRTableRow
+    Friend WithEvents xrTblFooter As DevExpress.XtraReports.UI.XRTable
+    Friend WithEvents xrTblShip As DevExpress.XtraReports.UI.XRTable
+
+    ''' <summary>
+    ''' The designer layout is not kept: ReportLayout builds the declared bands and controls.
+    ''' </summary>
+    Private Sub InitializeComponent()
+        ReportLayout.Create(Me)
+    End Sub
+
 End Class

@@ -67,10 +67,10 @@ Partial Public Class RiceBillOfLading
 
     Private Sub GroupFooter2_BeforePrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles GroupFooter2.BeforePrint
         Dim palletTypeSubReport As New PalletTypeSub()
-        palletTypeSubReport.DataSource = New DespatchPalletSummary(_sysArgs).GetSummaryByDespatch(_dispatchId)
+        palletTypeSubReport.DataSource = New BusinessObjects.DespatchPalletSummary(_sysArgs).GetSummaryByDespatch(_dispatchId)
         XrSubreport1.ReportSource = palletTypeSubReport
         Dim handlingUnitSubReport As New HandlingUnitSubReport()
-        Dim sourceTable As DataTable = New DespatchHandlingUnitSummary(_sysArgs).GetSummaryTableForReporting(_dispatchId)
+        Dim sourceTable As DataTable = New BusinessObjects.DespatchHandlingUnitSummary(_sysArgs).GetSummaryTableForReporting(_dispatchId)
         handlingUnitSubReport.DataSource = sourceTable
         ' The pallet subreport is always set; the handling-unit one is shown only when the summary
         ' has rows.

@@ -76,7 +76,7 @@ Partial Public Class RicePassingNotice
         If Not String.IsNullOrWhiteSpace(reg.OrganisationAddressThree) Then addr.Add(reg.OrganisationAddressThree)
         lblOrgAddress2.Text = String.Join(", ", addr)
 
-        Me.SetPictureBoxImage(XrPictureBox1.Name, reg.CompanyLogo)
+        ReportHelper.SetPictureBoxImage(Me, XrPictureBox1.Name, reg.CompanyLogo)
 
         ' The count check keeps Rows(0) from throwing on an empty table. The footer is hidden only
         ' when the first row's delivery note is empty.

@@ -24,12 +24,12 @@ Partial Public Class RicePassingNotice
         ' Both subreports are rebuilt from the stored dispatch id each time the group footer
         ' prints.
         Dim rpt = New PalletTypeSub
-        rpt.DataSource = New DespatchPalletSummary(_sysArgs).GetSummaryByDespatch(_dispatchId)
+        rpt.DataSource = New BusinessObjects.DespatchPalletSummary(_sysArgs).GetSummaryByDespatch(_dispatchId)
 
         XrSubreport1.ReportSource = rpt
 
         Dim rptHandlingUnit = New HandlingUnitSubReport
-        Dim hu = New DespatchHandlingUnitSummary(_sysArgs)
+        Dim hu = New BusinessObjects.DespatchHandlingUnitSummary(_sysArgs)
 
         Dim dt = hu.GetSummaryTableForReporting(_dispatchId)
 

@@ -48,7 +48,7 @@ Partial Public Class RunPackoutReportASP
         Dim packrun As New Packrun(_sysArgs)
         packrun.OpenRecord(_packrunIds.First)
 
-        Dim fi = New FilterArguments()
+        Dim fi = New vw_RunPackoutSummaryReportASP.FilterArguments()
         fi.PlantingId("=") = CInt(packrun.Planting.ID)
         ' This takes every run of the same planting that started on or before the end of this
         ' run's start day, so the table holds season-to-date rows. The current run's rows are then

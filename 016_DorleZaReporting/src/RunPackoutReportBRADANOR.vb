@@ -22,7 +22,7 @@ Partial Public Class RunPackoutReportBRADANOR
     Private _rejectAnalysisReport As DataTable = New DataTable
 
 
-    Public Sub New(sysArgs As ISystemArguments, packrunIds As List(Of Integer), reportTitle As String, rejectAnalysisReport As DataTable, Optional originalPackrunCode As String = "")
+    Public Sub New(sysArgs As ISystemArguments, packrunIds As List(Of Integer), reportTitle As String, Optional rejectAnalysisReport As DataTable = Nothing, Optional originalPackrunCode As String = "")
 
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
@@ -58,7 +58,7 @@ Partial Public Class RunPackoutReportBRADANOR
 
     Private Sub LoadReportData(originalPackrunCode As String)
 
-        Dim filter As New FilterArguments
+        Dim filter As New vw_RunPackoutSummaryReport.FilterArguments
         filter.PackrunIds("=") = _packrunIds
 
         _packoutReportDt = (New Vw_RunPackoutSummaryReport(_sysArgs, Nothing)).ListAsDataTable(filter)
@@ -390,5 +390,9 @@ Partial Public Class RunPackoutReportBRADANOR
 
     End Sub
 
+
+    Private Sub SetChartData()
+        PackoutChartData.SetChartData(xrSizeDistChart, xrGradeDistChart, CType(Me.DataSource, DataTable))
+    End Sub
 
 End Class

@@ -175,4 +175,8 @@ Partial Public Class RunPackoutReportBRADANORCombined
 
     End Sub
 
+    Private Sub SetChartData()
+        PackoutChartData.SetChartData(xrSizeDistChart, xrGradeDistChart, CType(Me.DataSource, DataTable))
+    End Sub
+
 End Class

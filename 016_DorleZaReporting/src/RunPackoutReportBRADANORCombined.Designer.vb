@@ -106,4 +106,13 @@ Partial Class RunPackoutReportBRADANORCombined
     Private _showChildPackruns As Boolean
     Private _IsSummmary As Boolean
     Friend WithEvents XrPageBreak1 As DevExpress.XtraReports.UI.XRPageBreak
+
+
+    ''' <summary>
+    ''' The designer layout is not kept: ReportLayout builds the declared bands and controls.
+    ''' </summary>
+    Private Sub InitializeComponent()
+        ReportLayout.Create(Me)
+    End Sub
+
 End Class

@@ -126,7 +126,7 @@ Public Class RunPackoutReportBrasaZaquash
             weightTable.Columns.Add("Weight")
             ' Only "Weight" test rows are kept. If none match, the band still prints with an empty
             ' table.
-            For Each row In (From row In _averageFruitCountDatasource.AsEnumerable Where row("SampleTestMethodDescription").Equals("Weight"))
+            For Each row In (From testRow In _averageFruitCountDatasource.AsEnumerable Where testRow("SampleTestMethodDescription").Equals("Weight"))
                 Dim newWeightRow As DataRow = weightTable.NewRow
                 newWeightRow("Weight") = row.NzDec("ItemValue")
                 weightTable.Rows.Add(newWeightRow)

@@ -74,12 +74,12 @@ Partial Public Class RunPackoutReportCYNETEC
             Dim sumPkWts = CDec(filteredVals.Sum(Function(dr) dr.Sum(Function(gr) CInt(gr("PackedWeight")))))
             Dim average = 0D
 
-            For Each fV In filteredVals
-                Dim percent = CDec(fV.Sum(Function(gr) CInt(gr("PackedWeight"))) / sumPkWts)
+            For Each fVal In filteredVals
+                Dim percent = CDec(fVal.Sum(Function(gr) CInt(gr("PackedWeight"))) / sumPkWts)
                 ' Each size range counts at its midpoint, weighted by its share of the grade's
                 ' packed weight. For example, 60–70 with 300 kg and 80–90 with 100 kg gives
                 ' 65×0.75 + 85×0.25 = 70.
-                Dim pSize = CDec((fV.Key.Min + fV.Key.Max) / 2)
+                Dim pSize = CDec((fVal.Key.Min + fVal.Key.Max) / 2)
                 average += pSize * percent
             Next
 

@@ -39,15 +39,15 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
 
     Private _sysArgs As Torvovia.Interfaces.ISystemArguments
     Private _packrunIds As List(Of Integer)
-    Private _packoutReportDt As New Data.DataTable
-    Private _tippedReportDt As New Data.DataTable
-    Private _rejectAnalysisReport As New Data.DataTable
-    Private _ytdData As New Data.DataTable
+    Private _packoutReportDt As New DataTable
+    Private _tippedReportDt As New DataTable
+    Private _rejectAnalysisReport As New DataTable
+    Private _ytdData As New DataTable
     Private _useScaleRebate As Boolean
     Private _totalMarketableTces As Decimal = 0.0
     Private _totalMarketableKgs As Decimal = 0.0
 
-    Public Sub New(sysArgs As Torvovia.Interfaces.ISystemArguments, packrunIds As List(Of Integer), reportTitle As String, rejectAnalysisReport As Data.DataTable)
+    Public Sub New(sysArgs As Torvovia.Interfaces.ISystemArguments, packrunIds As List(Of Integer), reportTitle As String, rejectAnalysisReport As DataTable)
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
         _sysArgs = sysArgs
@@ -127,7 +127,7 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
             totalProduce = CDec(_packoutReportDt.AsEnumerable.FirstOrDefault()("TotalPackedWeight"))
         End If
 
-        Dim tippedWeightCol = New Data.DataColumn("TippedWeight", GetType(Decimal))
+        Dim tippedWeightCol = New DataColumn("TippedWeight", GetType(Decimal))
         ' Adding a column with a DefaultValue fills the rows already in the table, so every row
         ' carries the same total.
         tippedWeightCol.DefaultValue = totalProduce
@@ -141,7 +141,7 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
             ' If the query fails, the Units and Crates columns are never added.
             Try
                 Dim sqlCmd = .GetSqlStringCommand(tippedQuery)
-                .AddInParameter(sqlCmd, "PackrunId", Data.DbType.Int32, _packrunIds(0))
+                .AddInParameter(sqlCmd, "PackrunId", DbType.Int32, _packrunIds(0))
                 Dim tippedTable = Data.ExecuteDataTable(_sysArgs, Nothing, sqlCmd)
                 Dim units As Integer
                 ' An aggregate with no GROUP BY returns one row even when nothing matches.
@@ -153,7 +153,7 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
                     Catch ex As Exception
                         units = 0
                     End Try
-                    tippedWeightCol = New Data.DataColumn("Units", GetType(Int32))
+                    tippedWeightCol = New DataColumn("Units", GetType(Int32))
                     tippedWeightCol.DefaultValue = units
                     _packoutReportDt.Columns.Add(tippedWeightCol)
 
@@ -163,7 +163,7 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
                     Catch ex As Exception
                         crates = 0
                     End Try
-                    tippedWeightCol = New Data.DataColumn("Crates", GetType(Int32))
+                    tippedWeightCol = New DataColumn("Crates", GetType(Int32))
                     tippedWeightCol.DefaultValue = crates
                     _packoutReportDt.Columns.Add(tippedWeightCol)
                 End If

@@ -1,3 +1,4 @@
+Imports DorleZa.Reporting.ReportHelper
 Imports System.Data.SqlClient
 Imports System.Drawing.Printing
 
@@ -201,9 +202,9 @@ Public Class RunPackoutReportDalvaTroVelralin
             Dim obj = New BusinessObjects.PackoutReportText(_sysArgs)
             Dim pReportText = obj.ListAsPackoutReportTexts
             If pReportText.Count > 0 Then
-                For Each text In pReportText
-                    If reportDate >= text.PackedOnFrom And reportDate <= text.PackedOnTo Then
-                        Me.lblPackoutReportText.Text = text.ReportText
+                For Each packoutText In pReportText
+                    If reportDate >= packoutText.PackedOnFrom And reportDate <= packoutText.PackedOnTo Then
+                        Me.lblPackoutReportText.Text = packoutText.ReportText
                     End If
                 Next
             End If
@@ -275,4 +276,8 @@ Public Class RunPackoutReportDalvaTroVelralin
         lblPackoutReportComments.Text = commentText
 
     End Sub
+    Private Sub SetChartData()
+        PackoutChartData.SetChartData(xrSizeDistChart, xrGradeDistChart, CType(Me.DataSource, DataTable))
+    End Sub
+
 End Class

@@ -151,4 +151,8 @@ Partial Public Class RunPackoutReportEVRETOCombined
     End Sub
 
 
+    Private Sub SetChartData()
+        PackoutChartData.SetChartData(xrSizeDistChart, xrGradeDistChart, CType(Me.DataSource, DataTable))
+    End Sub
+
 End Class

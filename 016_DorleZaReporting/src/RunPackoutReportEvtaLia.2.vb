@@ -12,6 +12,14 @@ Partial Public Class RunPackoutReportEvtaLia
     Private _packoutReportDt As DataTable
     Private _rejectAnalysisReport As DataTable
 
+    Public Sub New(ByVal sysArgs As ISystemArguments, ByVal packrunIds As List(Of Integer), ByVal reportTitle As String, ByVal rejectAnalysisReport As DataTable)
+        InitializeComponent()
+        _sysArgs = sysArgs
+        _packrunIds = packrunIds
+        _rejectAnalysisReport = rejectAnalysisReport
+        Me.DisplayName = reportTitle
+    End Sub
+
     Friend WithEvents XrTableCell33 As DevExpress.XtraReports.UI.XRTableCell
     Friend WithEvents XrTableCell36 As DevExpress.XtraReports.UI.XRTableCell
     Friend WithEvents lblTotal As DevExpress.XtraReports.UI.XRTableCell
@@ -85,5 +93,9 @@ Partial Public Class RunPackoutReportEvtaLia
     End Sub
 
 #End Region
+
+    Private Sub SetChartData()
+        PackoutChartData.SetChartData(xrSizeDistChart, xrGradeDistChart, CType(Me.DataSource, DataTable))
+    End Sub
 
 End Class

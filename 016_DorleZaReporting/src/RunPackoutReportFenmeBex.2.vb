@@ -168,4 +168,8 @@ Partial Public Class RunPackoutReportFenmeBex
 
     End Sub
 
+    Private Sub SetChartData()
+        PackoutChartData.SetChartData(xrSizeDistChart, xrGradeDistChart, CType(Me.DataSource, DataTable))
+    End Sub
+
 End Class

@@ -149,7 +149,7 @@ Partial Class RunPackoutReportRicePresize
          Dim ColumnExpression62 As DevExpress.DataAccess.Sql.ColumnExpression = New DevExpress.DataAccess.Sql.ColumnExpression()
          Dim Column63 As DevExpress.DataAccess.Sql.Column = New DevExpress.DataAccess.Sql.Column()
          Dim ColumnExpression63 As DevExpress.DataAccess.Sql.ColumnExpression = New DevExpress.DataAccess.Sql.ColumnExpression()
-         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(RunPackoutReportRicePresize))
+         Dim resources As System.ComponentModel.ComponentResourceManager = New ReportResources(GetType(RunPackoutReportRicePresize))
          Me.Detail = New DevExpress.XtraReports.UI.DetailBand()
          Me.TopMargin = New DevExpress.XtraReports.UI.TopMarginBand()
          Me.BottomMargin = New DevExpress.XtraReports.UI.BottomMarginBand()

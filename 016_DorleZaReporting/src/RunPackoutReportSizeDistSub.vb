@@ -45,4 +45,8 @@ Public Class RunPackoutReportSizeDistSub
 
 #End Region
 
+    Private Sub SetChartData()
+        PackoutChartData.SetChartData(xrSizeDistChart, xrGradeDistChart, CType(Me.DataSource, DataTable), _chartByTces)
+    End Sub
+
 End Class

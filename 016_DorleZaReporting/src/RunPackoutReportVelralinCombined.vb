@@ -215,4 +215,8 @@ Partial Public Class RunPackoutReportVelralinCombined
 
 #End Region
 
+    Private Sub SetChartData()
+        PackoutChartData.SetChartData(xrSizeDistChart, xrGradeDistChart, CType(Me.DataSource, DataTable))
+    End Sub
+
 End Class

@@ -5,7 +5,7 @@ Partial Class SELRETORBillOfLading
 
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponentPart2()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(SELRETORBillOfLading))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New ReportResources(GetType(SELRETORBillOfLading))
         Me.XrTableCell9.StylePriority.UseFont = False
         Me.XrTableCell9.StylePriority.UseTextAlignment = False
         Me.XrTableCell9.Text = "Salesperson:"

@@ -43,6 +43,12 @@ Partial Public Class SELRETORBillOfLading
     'Parameter values
     Private _dispatchId As Integer
 
+    Public Sub New(ByVal sysArgs As ISystemArguments, ByVal dispatchId As Integer)
+        InitializeComponent()
+        _sysArgs = sysArgs
+        _dispatchId = dispatchId
+    End Sub
+
     Private Sub ReportHeader_BeforePrint(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles ReportHeader.BeforePrint
 
         Dim despatchRecord As New Despatch(_sysArgs)

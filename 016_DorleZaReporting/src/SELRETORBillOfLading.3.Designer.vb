@@ -6,7 +6,7 @@ Partial Public Class SELRETORBillOfLading
     'It can be modified using the Report Designer
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponentPart3()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(SELRETORBillOfLading))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New ReportResources(GetType(SELRETORBillOfLading))
         CType(Me.XrLabel88, DevExpress.XtraReports.UI.XRControl).StylePriority.UsePadding = False
         CType(Me.XrLabel88, DevExpress.XtraReports.UI.XRControl).StylePriority.UseTextAlignment = False
         CType(Me.XrLabel88, DevExpress.XtraReports.UI.XRFieldEmbeddableControl).Text = "Loose debris has been removed from trailer."

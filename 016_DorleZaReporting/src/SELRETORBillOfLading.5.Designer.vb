@@ -6,7 +6,7 @@ Partial Public Class SELRETORBillOfLading
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponentPart6()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(SELRETORBillOfLading))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New ReportResources(GetType(SELRETORBillOfLading))
         Me.XrLabel232.StylePriority.UsePadding = False
         Me.XrLabel232.StylePriority.UseTextAlignment = False
         Me.XrLabel232.Text = "•"

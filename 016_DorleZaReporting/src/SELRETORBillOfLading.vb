@@ -4,7 +4,7 @@ Partial Public Class SELRETORBillOfLading
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponentPart5()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(SELRETORBillOfLading))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New ReportResources(GetType(SELRETORBillOfLading))
         Me.XrLabel152.StylePriority.UseTextAlignment = false
         Me.XrLabel152.Text = resources.GetString("XrLabel152.Text")
         Me.XrLabel152.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopLeft

@@ -17,6 +17,13 @@ Partial Public Class SELRETORCarrierConfirmation
     Friend WithEvents lblPhone As DevExpress.XtraReports.UI.XRTableCell
     Friend WithEvents lblWhrseAddress3 As DevExpress.XtraReports.UI.XRTableCell
 
+    Private _sysArgs As ISystemArguments
+
+    Public Sub New(ByVal sysArgs As ISystemArguments)
+        InitializeComponent()
+        _sysArgs = sysArgs
+    End Sub
+
     Private Sub SetShippingDetails()
         ' Ship-to always comes from the first row of the data source, while the customer comes
         ' from the current row.

@@ -71,4 +71,25 @@ Partial Class SelriVelConsignmentNote
     Friend WithEvents XrTableCell71 As DevExpress.XtraReports.UI.XRTableCell
     Friend WithEvents XrTable11 As DevExpress.XtraReports.UI.XRTable
     Friend WithEvents XrTableRow29 As DevExpress.XtraReports.UI.XRTableRow
+    Friend WithEvents ReportFooter As DevExpress.XtraReports.UI.ReportFooterBand
+    Friend WithEvents GroupFooter1 As DevExpress.XtraReports.UI.GroupFooterBand
+    Friend WithEvents ReportHeader As DevExpress.XtraReports.UI.ReportHeaderBand
+    Friend WithEvents XrTableCell16 As DevExpress.XtraReports.UI.XRTableCell
+    Friend WithEvents lblDestinationAddress0 As DevExpress.XtraReports.UI.XRLabel
+    Friend WithEvents lblDestinationAddress1 As DevExpress.XtraReports.UI.XRLabel
+    Friend WithEvents lblDestinationAddress2 As DevExpress.XtraReports.UI.XRLabel
+    Friend WithEvents lblDestinationAddress3 As DevExpress.XtraReports.UI.XRLabel
+    Friend WithEvents lblSourceAddress1 As DevExpress.XtraReports.UI.XRLabel
+    Friend WithEvents lblSourceAddress2 As DevExpress.XtraReports.UI.XRLabel
+    Friend WithEvents lblSourceAddress3 As DevExpress.XtraReports.UI.XRLabel
+    Friend WithEvents lblTotalPallets As DevExpress.XtraReports.UI.XRLabel
+    Friend WithEvents pbCompanyLogo As DevExpress.XtraReports.UI.XRPictureBox
+
+    ''' <summary>
+    ''' The designer layout is not kept: ReportLayout builds the declared bands and controls.
+    ''' </summary>
+    Private Sub InitializeComponent()
+        ReportLayout.Create(Me)
+    End Sub
+
 End Class

@@ -234,7 +234,7 @@ Partial Class SelriVelPalletCard
 		Dim ColumnExpression98 As DevExpress.DataAccess.Sql.ColumnExpression = New DevExpress.DataAccess.Sql.ColumnExpression()
 		Dim Column99 As DevExpress.DataAccess.Sql.Column = New DevExpress.DataAccess.Sql.Column()
 		Dim ColumnExpression99 As DevExpress.DataAccess.Sql.ColumnExpression = New DevExpress.DataAccess.Sql.ColumnExpression()
-		Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(SelriVelPalletCard))
+		Dim resources As System.ComponentModel.ComponentResourceManager = New ReportResources(GetType(SelriVelPalletCard))
 		Me.Detail = New DevExpress.XtraReports.UI.DetailBand()
 		Me.TopMargin = New DevExpress.XtraReports.UI.TopMarginBand()
 		Me.BottomMargin = New DevExpress.XtraReports.UI.BottomMarginBand()

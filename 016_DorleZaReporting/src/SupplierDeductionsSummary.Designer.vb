@@ -21,7 +21,7 @@ Partial Class SupplierDeductionsSummary
     'Do not modify it using the code editor.
     <Global.System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(SupplierDeductionsSummary))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New ReportResources(GetType(SupplierDeductionsSummary))
         Dim XrSummary1 As DevExpress.XtraReports.UI.XRSummary = New DevExpress.XtraReports.UI.XRSummary()
         Dim XrSummary2 As DevExpress.XtraReports.UI.XRSummary = New DevExpress.XtraReports.UI.XRSummary()
         Dim XrSummary3 As DevExpress.XtraReports.UI.XRSummary = New DevExpress.XtraReports.UI.XRSummary()

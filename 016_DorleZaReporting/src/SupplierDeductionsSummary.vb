@@ -7,7 +7,7 @@ Imports Torvovia.Core
 Public Class SupplierDeductionsSummary
     Inherits BaseReportPortrait
 
-    Private mReportArgs As ReportDataFactory.SupplierDeductionsSummaryCriteriaArguments
+    Private mReportArgs As DorleZa.BusinessObjects.ReportDataFactory.SupplierDeductionsSummaryCriteriaArguments
     Private mGroupBy As DorleZaConstants.SupplierDeductionsSummaryGroupByCriteriaIndex = DorleZaConstants.SupplierDeductionsSummaryGroupByCriteriaIndex.fpSupplierDeductionsSummaryGroupByPaymentRun
     Private mShowProductDetails As Boolean = False
     ''' <summary>
@@ -30,7 +30,7 @@ Public Class SupplierDeductionsSummary
         End Get
     End Property
 
-    Public Sub New(ByVal sysArgs As ISystemArguments, ByVal szReportTitle As String, ByVal args As ReportDataFactory.SupplierDeductionsSummaryCriteriaArguments)
+    Public Sub New(ByVal sysArgs As ISystemArguments, ByVal szReportTitle As String, ByVal args As DorleZa.BusinessObjects.ReportDataFactory.SupplierDeductionsSummaryCriteriaArguments)
         MyBase.New(sysArgs, szReportTitle)
         InitializeComponent()
 
@@ -142,7 +142,7 @@ Public Class SupplierDeductionsSummary
             ' A new sub-report and data query are made for every detail row, collapsed or not; a
             ' collapsed row is only skipped later, in xrsrProductDetails_BeforePrint.
             Dim subReport As New SupplierDeductionsSubReport
-            subReport.DataSource = ReportDataFactory.GetSupplierDeductionsSummaryDataSource(mSysArgs, mReportArgs)
+            subReport.DataSource = DorleZa.BusinessObjects.ReportDataFactory.GetSupplierDeductionsSummaryDataSource(mSysArgs, mReportArgs)
 
             xrsrProductDetails.ReportSource = subReport
         End If

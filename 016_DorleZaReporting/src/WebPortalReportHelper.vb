@@ -39,7 +39,7 @@ Public Class WebPortalReportHelper
                         ' A regrade packrun is swapped for the packrun it regrades, so the
                         ' combined report is always rooted at the main run, whichever one was
                         ' picked.
-                        If mainPackrun.PackrunTypeId = IPackrun.PackrunTypeIndex.Regrade Then mainPackrun = mainPackrun.RegradePackrun
+                        If mainPackrun.PackrunTypeId = DorleZa.Interfaces.Enumerators.PackrunTypeIndex.Regrade Then mainPackrun = mainPackrun.RegradePackrun
                         packruns.Add(mainPackrun.ID)
                         For Each regradeId As Integer In mainPackrun.RegradePackruns.Select(Function(p) CInt(p.ID))
                             packruns.Add(regradeId)

@@ -295,7 +295,7 @@ Partial Public MustInherit Class BaseBusinessClass
     End Function
 
 
-    Public Function BulkUpdateFields(ByVal fargs As BaseFilterArguments, useTransaction As Boolean, ByVal ParamArray fields() As BulkUpdateField) As IMethodResult
+    Public Function BulkUpdateFields(ByVal fargs As IFilterArguments, useTransaction As Boolean, ByVal ParamArray fields() As BulkUpdateField) As IMethodResult
 
         If DbTransaction Is Nothing AndAlso useTransaction Then
             Return Util.WrapActionInTransaction(SysArgs, Function(tx) BulkUpdateFields(SysArgs, tx, Nothing, fargs, fields), False)
@@ -462,12 +462,12 @@ Partial Public MustInherit Class BaseBusinessClass
 
     End Sub
 
-    Public Sub SetPropertiesFromDataRow(dataRow As DataRow)
+    Public Sub SetPropertiesFromDataRow(dataRow As DataRow, ParamArray excludedFields() As String)
         Dim trace As String = String.Empty
 
         For Each fieldname In GetFieldNames()
-            ' Columns missing from the source row keep their current values.
-            If dataRow.Table.Columns.Contains(fieldname) Then
+            ' Columns missing from the source row, and excluded fields, keep their current values.
+            If dataRow.Table.Columns.Contains(fieldname) AndAlso Not excludedFields.Contains(fieldname, StringComparer.OrdinalIgnoreCase) Then
                 ' Byte arrays are compared by content, because Equals on arrays compares
                 ' references and would always report a change.
                 If (TypeOf (mDataRow.Item(fieldname)) Is Byte()) Then
@@ -483,6 +483,11 @@ Partial Public MustInherit Class BaseBusinessClass
             End If
         Next
     End Sub
+
+    Public Function PopulatePropertiesFromDataRow(dataRow As DataRow, ParamArray excludedFields() As String) As IMethodResult
+        SetPropertiesFromDataRow(dataRow, excludedFields)
+        Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+    End Function
 
     Public Overridable Property OldId As Object Implements IDataObject.OldId
 
@@ -704,6 +709,17 @@ Partial Public MustInherit Class BaseBusinessClass
         End Try
 
         Return New MethodResult(IMethodResult.MethodResultStatus.Good)
+    End Function
+
+    ''' <summary>
+    ''' Bulk delete with the EnforceDelete this object already has.
+    ''' </summary>
+    Public Function BulkDeleteRecordsByFilterArguments(ByVal filterArgs As IFilterArguments) As IMethodResult
+        Return BulkDeleteRecordsByFilterArguments(filterArgs, Me.EnforceDelete)
+    End Function
+
+    Public Function DeleteRecordsByFilterArguments(ByVal filterArgs As IFilterArguments, Optional ByVal ignoreWarnings As Boolean = False) As IMethodResult
+        Return DeleteRecordsByFilterArguments(filterArgs, True, ignoreWarnings)
     End Function
 
     Public Overridable Function DeleteRecordsByFilterArguments(ByVal filterArgs As IFilterArguments, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As IMethodResult Implements IDataObject.DeleteRecordsByFilterArguments
@@ -954,6 +970,18 @@ Partial Public MustInherit Class BaseBusinessClass
     End Function
     Protected Const SQL_RecordCount As String = "SELECT COUNT(*) As Tally FROM "
 
+    ''' <summary>
+    ''' The DbType of a field, read from the column type of this object's data table (tableName is
+    ''' the table that data table holds).
+    ''' </summary>
+    Protected Function GetDataBaseType(ByVal tableName As String, ByVal fieldName As String) As DbType
+        Return Util.GetDbType(mDataTable.Columns(fieldName).DataType)
+    End Function
+
+    Protected Shared Function CreateForeignKeyConstraintErrorMessage(ByVal szExceptionMessage As String) As String
+        Return CoreApplication.CreateForeignKeyConstraintErrorMessage(szExceptionMessage)
+    End Function
+
     Protected Overridable Function GetIdByCode(Of T)(value As String) As T
         Dim selectIdSQL As String = "SELECT " & ValueMember & " FROM " & TableName
         Dim args As List(Of IFilterParameter) = New List(Of IFilterParameter)
@@ -1104,6 +1132,10 @@ Partial Public MustInherit Class BaseBusinessClass
         End Set
     End Property
     Public Overridable Property ConcurTimeStamp() As Byte() Implements IDataObject.ConcurTimeStamp, IRadConcurTimeStamp.ConcurTimeStamp
+    ''' <summary>
+    ''' The concurrency column; its output parameter carries the same name.
+    ''' </summary>
+    Protected ReadOnly Property ConcurTimeStampFieldName As String = "ConcurTimeStamp"
     Public Overridable Property EnforceDelete() As Boolean Implements IDataObject.EnforceDelete
 
     Private mUsesDeletedDate As Boolean
@@ -1124,6 +1156,11 @@ Partial Public MustInherit Class BaseBusinessClass
         End Set
     End Property
     Public Overridable Property DeletedDateFieldName() As String = "DeletedDate" Implements IDataObject.DeletedDateFieldName
+    Protected ReadOnly Property UsesDeletedDateField As String
+        Get
+            Return DeletedDateFieldName
+        End Get
+    End Property
 
     Public Overridable Property RecordIsDeleted() As Boolean Implements IDataObject.RecordIsDeleted
 
@@ -1327,6 +1364,13 @@ Partial Public MustInherit Class BaseBusinessClass
         Else
             ' Application ending
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Deserialisation (Facility's WCF constructor): set up as the parameterless constructor does.
+    ''' </summary>
+    Protected Sub New(ByVal info As System.Runtime.Serialization.SerializationInfo, ByVal context As System.Runtime.Serialization.StreamingContext)
+        Me.New()
     End Sub
 
     Public Sub New(transaction As DbTransaction)

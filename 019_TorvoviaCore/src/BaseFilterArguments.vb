@@ -193,7 +193,7 @@ Imports Torvovia.Interfaces
     Public Sub AddParameter(tableName As String, fieldName As String, value As String, arithOperator As String)
         SetFilter(tableName, fieldName, DbType.String, value, arithOperator)
     End Sub
-    Public Sub AddParameter(tableName As String, fieldName As String, dataType As DbType, value As Object, arithOperator As String)
+    Public Sub AddParameter(tableName As String, fieldName As String, dataType As DbType, value As Object, arithOperator As String) Implements IFilterArguments.AddParameter
         SetFilter(tableName, fieldName, dataType, value, arithOperator)
     End Sub
     Public Sub AddDefaultDeletedDateParameter(tableName As String, fieldName As String)
@@ -314,9 +314,9 @@ Imports Torvovia.Interfaces
 
         SetFilter(tableName, fieldName, dataType, value, arithOperator, description, fieldName, False)
     End Sub
-    Public Overridable Sub SetFilter(tableName As String, fieldName As String, dataType As DbType, value As Object, arithOperator As String, description As String, parameterName As String)
-
-        SetFilter(tableName, fieldName, dataType, value, arithOperator, description, parameterName, False)
+    Public Overridable Sub SetFilter(tableName As String, fieldName As String, dataType As DbType, value As Object, Optional arithOperator As String = EQUALS_OPERATOR, Optional description As String = Nothing, Optional parameterName As String = Nothing)
+        ' A left-out description or parameter name falls back to the field name, as in the five-argument overload.
+        SetFilter(tableName, fieldName, dataType, value, arithOperator, If(description, fieldName), If(parameterName, fieldName), False)
     End Sub
     Public Overridable Sub SetFilter(tableName As String, fieldName As String, dataType As DbType, value As Object, arithOperator As String, description As String, parameterName As String, excludeFromDescription As Boolean)
         Dim param As FilterParameter = Nothing
@@ -553,6 +553,13 @@ Imports Torvovia.Interfaces
             parameterName = fieldName
         End If
         Return Me.GetFilterValue(Of T)(tableName, parameterName, ifNull)
+    End Function
+    ''' <summary>
+    ''' The business objects' filter getters name the table and the parameter only: no filter gives
+    ''' the type's default.
+    ''' </summary>
+    Public Overridable Function GetFilterValue(Of T)(tableName As String, parameterName As String) As T
+        Return Me.GetFilterValue(Of T)(tableName, parameterName, Nothing)
     End Function
     Public Overridable Function GetFilterValue(Of T)(tableName As String, parameterName As String, ifNull As T) As T
         Dim param As FilterParameter = Nothing

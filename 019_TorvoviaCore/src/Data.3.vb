@@ -91,6 +91,18 @@ Partial Public NotInheritable Class Data
   ''' </summary>
   ''' <param name="filterArgs">List of filter parameters in the required where</param>
   ''' <returns>Where filter string (with "Where" prefixed) where the constraint is a list of filter parameters separted by the given logical operator</returns>
+  ''' <summary>
+  ''' A value as T-SQL literal text, for SQL that is built as text (Pack.BulkUpdate): text quoted
+  ''' with its quotes doubled, dates in ISO form, booleans as 1/0, enums and numbers invariant.
+  ''' </summary>
+  Public Shared Function GetWhereCriteriaSQLValueString(ByVal value As Object) As String
+    If TypeOf value Is String OrElse TypeOf value Is Char OrElse TypeOf value Is Guid Then Return "N'" & value.ToString.Replace("'", "''") & "'"
+    If TypeOf value Is Date Then Return "'" & CDate(value).ToString("yyyy-MM-ddTHH:mm:ss.fff", Globalization.CultureInfo.InvariantCulture) & "'"
+    If TypeOf value Is Boolean Then Return If(CBool(value), "1", "0")
+    If TypeOf value Is [Enum] Then Return Convert.ToInt64(value).ToString(Globalization.CultureInfo.InvariantCulture)
+    Return Convert.ToString(value, Globalization.CultureInfo.InvariantCulture)
+  End Function
+
   Public Shared Function CreateWhereFromArrayList(ByVal filterArgs As IFilterArguments) As String
 
     If filterArgs Is Nothing Then

@@ -168,9 +168,24 @@ Public Class MethodResult
     End If
   End Sub
 
+  ''' <summary>
+  ''' Sets the error message from messageFormat and args, as ThrowIfError does, and returns this result.
+  ''' </summary>
+  Public Function WithFormat(messageFormat As String, ParamArray args() As Object) As IMethodResult Implements IMethodResult.WithFormat
+    Me.ErrorMessage = If(args.Length > 0, String.Format(messageFormat, args), messageFormat)
+    Return Me
+  End Function
+
   Public Function ToValidationString(Optional delim As String = vbCrLf) As String Implements IMethodResult.ToValidationString
     ' An empty list gives an empty string.
     Return Join(Me.ValidationErrors.Select(Function(ve) ve.ErrorMessage).ToArray, delim)
+  End Function
+
+  ''' <summary>
+  ''' A shallow copy: the copy shares the validation error list and the exception.
+  ''' </summary>
+  Public Function Clone() As MethodResult
+    Return DirectCast(Me.MemberwiseClone(), MethodResult)
   End Function
 
 #End Region

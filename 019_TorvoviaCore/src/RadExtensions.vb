@@ -416,6 +416,23 @@ Public Module RadExtensions
         Return Nz(row, fieldName, 0D)
     End Function
 
+    <Extension()>
+    Public Function NzBool(row As DataRow, fieldName As String) As Boolean
+        Return Nz(row, fieldName, False)
+    End Function
+
+    ''' <summary>
+    ''' CopyToDataTable, except that no rows give an empty copy of the source table's columns
+    ''' (CopyToDataTable throws then).
+    ''' </summary>
+    <Extension()>
+    Public Function CopyToDataTableElseClone(rows As IEnumerable(Of DataRow)) As DataTable
+        If rows.Any() Then Return rows.CopyToDataTable()
+        ' A row collection from AsEnumerable keeps its source table in the non-public Table property.
+        Dim source = TryCast(rows.GetType().GetProperty("Table", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)?.GetValue(rows), DataTable)
+        Return If(source Is Nothing, New DataTable(), source.Clone())
+    End Function
+
     ''' <summary>
     ''' Tries to retrieve the field value. If the value is Nothing or
     ''' not convertible to a string then the passed in IfNull default 

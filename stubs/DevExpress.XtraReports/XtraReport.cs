@@ -587,9 +587,12 @@ namespace DevExpress.XtraReports.UI
         public PrintingSystemBase PrintingSystem { get { return ps ?? (ps = new PrintingSystem()); } }
         public PageList Pages { get { return PrintingSystem.Pages; } }
 
+        // The report's own BeforePrint runs first (cancelling it prints nothing), its AfterPrint last.
         internal void RenderDocument(DocWriter w)
         {
+            if (!OnBeforePrint()) return;
             Render(w, MasterReport != null ? MasterReport.Report?.GetCurrentRow() : null);
+            OnAfterPrint();
         }
 
         public void CreateDocument() { CreateDocument(false); }

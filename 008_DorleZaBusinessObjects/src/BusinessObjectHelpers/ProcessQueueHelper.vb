@@ -60,7 +60,7 @@ Public Class ProcessQueueHelper
             Dim fargs As New ProcessQueue.FilterArguments
             fargs.ParentTypeId = items.ParentTypeId
             fargs.ProcessTypeId = items.TypeId
-            fargs.ParentId = subList.ToList
+            fargs.ParentIds = subList.ToList
 
             _businessObject.EnforceDelete = True
             Dim methodResult = _businessObject.BulkDeleteRecordsByFilterArguments(fargs)
@@ -93,9 +93,9 @@ Public Class ProcessQueueHelper
             Dim fargs As New ProcessQueue.FilterArguments
             fargs.ParentTypeId = items.ParentTypeId
             fargs.ProcessTypeId = items.TypeId
-            fargs.ParentId = subList.ToList
+            fargs.ParentIds = subList.ToList
 
-            Dim bulkUpdateField As New BulkUpdateField(ProcessQueue.ColumnNames.ProcessStatusId, newStatus)
+            Dim bulkUpdateField As New BulkUpdateField(ProcessQueue.FieldNames.ProcessStatusId, newStatus)
             Dim methodResult = _businessObject.BulkUpdateFields(fargs, True, {bulkUpdateField})
             If Not methodResult.IsSuccessful Then Return methodResult
         Next

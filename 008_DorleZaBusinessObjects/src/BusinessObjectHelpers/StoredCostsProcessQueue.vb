@@ -173,7 +173,7 @@ Public Class StoredCostsProcessQueue
                 Case GetType(CreditNoteOperationalCost)
                     Return QueueCreditNotePalletLines(parentIds)
                 Case GetType(PaymentAccountOperationalCost)
-                    Dim _appReg As IAppReg = Registry.AppReg(sysArgs, dbTrans)
+                    Dim _appReg As DorleZa.RegistryWrappers.AppRegistryWraper = Registry.AppReg(sysArgs, dbTrans)
                     If _appReg.UsePaymentAccounts Then
                         ' Distinct is applied only on this path; the queue methods get their
                         ' duplicates removed by Except.
@@ -528,16 +528,16 @@ Public Class StoredCostsProcessQueue
                     ' The Despatch, CashOnDelorvery, CreditNote and DebitNote groups all pass
                     ' their ParentIds to QueueDespatchPalletLines, so those ids are matched
                     ' against DespatchPallet.DespatchId. Groups with any other key are ignored.
-                    Case CharacteristicParentType.CharacteristicParentTypeIndex.Despatch,
-                             CharacteristicParentType.CharacteristicParentTypeIndex.CashOnDelorvery,
-                             CharacteristicParentType.CharacteristicParentTypeIndex.CreditNote,
-                             CharacteristicParentType.CharacteristicParentTypeIndex.DebitNote
+                    Case CharacteristicParent.CharacteristicParentIndex.Despatch,
+                             CharacteristicParent.CharacteristicParentIndex.CashOnDelorvery,
+                             CharacteristicParent.CharacteristicParentIndex.CreditNote,
+                             CharacteristicParent.CharacteristicParentIndex.DebitNote
                         ' ThrowIfError stops at the first failing group. Groups already handled
                         ' keep their inserts within the transaction.
                         QueueDespatchPalletLines(parentIds).ThrowIfError()
-                    Case CharacteristicParentType.CharacteristicParentTypeIndex.Packrun
+                    Case CharacteristicParent.CharacteristicParentIndex.Packrun
                         QueuePackrunPalletLines(parentIds).ThrowIfError()
-                    Case CharacteristicParentType.CharacteristicParentTypeIndex.PurchaseOrder
+                    Case CharacteristicParent.CharacteristicParentIndex.PurchaseOrder
                         QueuePurchaseOrderPalletLines(parentIds).ThrowIfError()
                 End Select
             Next

@@ -59,6 +59,8 @@ Partial Public Class PurchaseOrderInvoice
     Friend WithEvents XrTableCell1 As XRTableCell
     Friend WithEvents XrTableCell10 As XRTableCell
 
+    Private _sysArgs As ISystemArguments
+
     Public Sub New(sysArgs As ISystemArguments, purchaseOrderId As Integer)
         'This call is required by the Windows Form Designer.
         InitializeComponent()

@@ -1,0 +1,15 @@
+Namespace DalrovelDocuments
+Partial Public Class PaymentInvoice
+
+    Friend WithEvents GroupHeader2 As DevExpress.XtraReports.UI.GroupHeaderBand
+    Friend WithEvents GroupFooter2 As DevExpress.XtraReports.UI.GroupFooterBand
+
+    ''' <summary>
+    ''' The designer layout is not kept: ReportLayout builds the declared bands and controls.
+    ''' </summary>
+    Private Sub InitializeComponent()
+        ReportLayout.Create(Me)
+    End Sub
+
+End Class
+End Namespace

@@ -1,0 +1,18 @@
+Imports Torvovia.Interfaces
+
+''' <summary>
+''' MarketStorePackingSlip: its designer layout is not kept; ReportLayout builds the bands and controls it declares.
+''' </summary>
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
+Public Class MarketStorePackingSlip
+    Inherits DevExpress.XtraReports.UI.XtraReport
+
+    Public Sub New(ByVal sysArgs As ISystemArguments, ByVal orderId As Integer)
+        InitializeComponent()
+    End Sub
+
+    Private Sub InitializeComponent()
+        ReportLayout.Create(Me)
+    End Sub
+
+End Class

@@ -1,0 +1,11 @@
+Partial Public Class RunPackoutReportASP
+
+
+    ''' <summary>
+    ''' The designer layout is not kept: ReportLayout builds the declared bands and controls.
+    ''' </summary>
+    Private Sub InitializeComponent()
+        ReportLayout.Create(Me)
+    End Sub
+
+End Class

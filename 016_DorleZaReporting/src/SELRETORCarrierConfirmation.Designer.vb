@@ -1,0 +1,12 @@
+Partial Public Class SELRETORCarrierConfirmation
+
+    Friend WithEvents ghSale As DevExpress.XtraReports.UI.GroupHeaderBand
+
+    ''' <summary>
+    ''' The designer layout is not kept: ReportLayout builds the declared bands and controls.
+    ''' </summary>
+    Private Sub InitializeComponent()
+        ReportLayout.Create(Me)
+    End Sub
+
+End Class

@@ -74,7 +74,7 @@ Public Class InwardsReceiptHandler
     ''' values read through NzInt, are dropped, and duplicates are removed.
     ''' </summary>
     Public Shared Sub GetUnexportedIds(sysArgs As ISystemArguments, connection As GardeLinApiConnection, ByRef inwardsReceiptIds As List(Of Integer), ByRef packrunids As List(Of Integer))
-        Dim oSummary As New vw_TippedSummaryReceiptPackruns(sysArgs)
+        Dim oSummary As New vw_TippedSummaryReceiptPackruns(sysArgs, Nothing)
         Dim pSummary As New vw_TippedSummaryReceiptPackruns.FilterArguments
         pSummary.ExportedOverApi("=") = False
         Dim oFilterSimpleExportCharacteristic As New GardeLinApiConnectionInwardReceiptCharacteristic(sysArgs)
@@ -91,12 +91,12 @@ Public Class InwardsReceiptHandler
         ' the same as no rows.
         If inwardsReceiptIds.Count = 0 Then Return Nothing
 
-        Dim oInwards As New vw_InwardsReceiptApiExport(sysArgs)
+        Dim oInwards As New vw_InwardsReceiptApiExport(sysArgs, Nothing)
         Dim dtCombined As New DataTable
         For Each idBatch In inwardsReceiptIds.InBatches(1000)
             Dim pInwards As New vw_InwardsReceiptApiExport.FilterArguments
             pInwards.InwardsReceiptIds("=") = idBatch.ToList
-            dtCombined.Merge(New vw_InwardsReceiptApiExport(sysArgs).ListAsDataTable(pInwards))
+            dtCombined.Merge(New vw_InwardsReceiptApiExport(sysArgs, Nothing).ListAsDataTable(pInwards))
         Next
         Return dtCombined.AsEnumerable.CopyToDataTableElseClone
     End Function
@@ -108,7 +108,7 @@ Public Class InwardsReceiptHandler
         For Each idBatch In packrunIds.InBatches(1000)
             Dim pTippedSummary As New vw_TippedSummaryApiExport.FilterArguments
             pTippedSummary.PackrunIds("=") = idBatch.ToList
-            Dim dtSingleParent = New vw_TippedSummaryApiExport(sysArgs).ListAsDataTable(pTippedSummary)
+            Dim dtSingleParent = New vw_TippedSummaryApiExport(sysArgs, Nothing).ListAsDataTable(pTippedSummary)
             ' Previously exported rows must be added before calculating, so the bin ratios
             ' cover the whole pallet tree and not only the unexported pallets.
             dtSingleParent = IncludeExportedTippedSummaryData(sysArgs, dtSingleParent)
@@ -135,7 +135,7 @@ Public Class InwardsReceiptHandler
             pTippedSummary.OriginalPalletIds("=") = idBatch.ToList
             ' If all the pallets are selected, add the original record exported previously to the summary table
             ' with its associated bins. It will be calculated on the combined table later.
-            Dim dtOriginal As DataTable = New vw_TippedSummaryApiExport(sysArgs).ListAsDataTable(pTippedSummary)
+            Dim dtOriginal As DataTable = New vw_TippedSummaryApiExport(sysArgs, Nothing).ListAsDataTable(pTippedSummary)
             table.Merge(dtOriginal)
         Next
         ' The key is cleared again so later grouping and merging work on plain rows.
@@ -180,7 +180,7 @@ Public Class InwardsReceiptHandler
                     Dim drNew = targetTable.NewRow
                     ' Shared columns are copied from the first row only, so they are assumed
                     ' to be the same across the group.
-                    For Each ColumnNameValuePair In Group.First.ZipColumnsAndValues
+                    For Each ColumnNameValuePair In DorleZa.BusinessObjects.Util.ZipColumnsAndValues(Group.First)
                         If targetTable.Columns.Contains(ColumnNameValuePair.Item1.ColumnName) Then
                             drNew(ColumnNameValuePair.Item1.ColumnName) = ColumnNameValuePair.Item2
                         End If

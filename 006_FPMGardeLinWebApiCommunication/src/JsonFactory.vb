@@ -22,7 +22,7 @@ Public Class JsonFactory
     Public Shared Function Create(pallet As BusinessObjects.Pallet) As SohPalletJson
         Return New SohPalletJson() With _
             {
-                .PalletNumber = pallet.PalletNumber,
+                .PalletNumber = pallet.LookupField,
                 .PalletType = Create(pallet.PalletType),
                 .PartPallet = pallet.PartPallet,
                 .Site = Create(pallet.Facility),
@@ -70,7 +70,7 @@ Public Class JsonFactory
                 .Description = product.ProductDescription,
                 .FruitPieces = product.FruitPerPack,
                 .GradeCode = product.Grade.GradeCode,
-                .GrowingMethodCode = product.GrowingMethod.Code,
+                .GrowingMethodCode = product.GrowingMethod.DescriptionField,
                 .ProductGroupCode = product.ProductGroup.ProductGroupCode,
                 .PackTypeCode = product.HandlingUnit.HandlingUnitCode,
                 .ProductSizeCode = product.ProductSize.ProductSizeCode,

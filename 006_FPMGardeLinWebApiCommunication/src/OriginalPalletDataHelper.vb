@@ -24,7 +24,7 @@ Public Class OriginalPalletDataHelper
     ''' </summary>
     Public Sub InitCache()
 
-        With New BusinessObjects.vw_OriginalPalletData(_sysargs)
+        With New BusinessObjects.vw_OriginalPalletData(_sysargs, Nothing)
             _originalPalletDataCache = .ListAsDataTable(New BusinessObjects.vw_OriginalPalletData.FilterArguments())
         End With
 

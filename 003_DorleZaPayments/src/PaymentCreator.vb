@@ -48,7 +48,7 @@ Public Class PaymentCreator
                     Dim dr As DataRow = pil.CreateDataRow
                     pil.AddNew()
                     ' Only columns the line row has are copied; any other query column is skipped.
-                    For Each column In Util.ZipColumnsAndValues(drLine)
+                    For Each column In BusinessObjects.Util.ZipColumnsAndValues(drLine)
                         If dr.Table.Columns.Contains(column.Item1.ColumnName) Then
                             dr.Item(column.Item1.ColumnName) = column.Item2
                         End If
@@ -118,7 +118,7 @@ Public Class PaymentCreator
             accountArgs.Clear()
             papArgs.PaymentDate("<=") = payment.PaymentDate
             papArgs.PaymentGroupId = payment.PaymentGroupId
-            If payment.PaymentTypeId = IPaymentType.Lookups.Received Then
+            If payment.PaymentTypeId = PaymentType.PaymentTypeIndex.Received Then
                 accountArgs.IncludeInwardsReceipts = True
             End If
             Dim sql As String
@@ -344,10 +344,10 @@ Public Class PaymentCreator
                     ' flag to decide whether to calculate SoldTce or ReceivedTce
                     Select Case paymentAccountPayment.PaymentTypeId
 
-                        Case IPaymentType.Lookups.Received
+                        Case PaymentType.PaymentTypeIndex.Received
                             ' Use received TCE
                             newRow("Quantity") = row.NzDec("ReceivedTce")
-                        Case IPaymentType.Lookups.Sold
+                        Case PaymentType.PaymentTypeIndex.Sold
                             ' must utilise sold TCE if sold at some stage
                             newRow("Quantity") = row.NzDec("SoldTce")
                     End Select
@@ -637,7 +637,7 @@ Public Class PaymentCreator
                 .PaymentDate = Now
                 .PaymentTypeId = -1
                 .PaymentGroupId = paymentGroupId
-                .PaymentStatusId = IPaymentStatus.Lookups.Approved
+                .PaymentStatusId = PaymentStatus.PaymentStatusIndex.Approved
                 .IsInternal = True
                 .IsSnapshot = isSnapshot
                 .SkipDbUniquesness = True

@@ -161,7 +161,7 @@ Public Class PaymentPricingDataProvider
 
         Dim groupColumns As String() = {"PaymentAccountId", "PlantingId", "InwardsReceiptId", "PickTypeId"}
         ' Sales are matched to receipt rows on the same four columns, through Util.GroupData.
-        Dim saleGroup = salesTable.AsEnumerable.ToLookup(Function(dr As DataRow) Util.GroupData(dr, groupColumns))
+        Dim saleGroup = salesTable.AsEnumerable.ToLookup(Function(dr As DataRow) BusinessObjects.Util.GroupData(dr, groupColumns))
 
         Dim distinctPas = (From dr In receiptSummary.AsEnumerable Select dr.NzInt("PaymentAccountId")).Distinct.ToList()
 
@@ -192,7 +192,7 @@ Public Class PaymentPricingDataProvider
                 ' The lookup's Count is the number of distinct keys, so this skips the lookup only
                 ' when there are no sales at all.
                 If saleGroup.Count > 0 Then
-                    Dim sales = saleGroup(Util.GroupData(mainRow, groupColumns))
+                    Dim sales = saleGroup(BusinessObjects.Util.GroupData(mainRow, groupColumns))
                     ' The first sale in this order is the one that may be written onto the receipt
                     ' row itself, so the order decides which sale shares the row with the received
                     ' quantities.
@@ -255,7 +255,7 @@ Public Class PaymentPricingDataProvider
             Else
                 '' Create a copy of receiptRow, minus the sales data
                 rowToUse = receiptRow.Table.NewRow
-                For Each col As Tuple(Of DataColumn, Object) In Util.ZipColumnsAndValues(receiptRow)
+                For Each col As Tuple(Of DataColumn, Object) In BusinessObjects.Util.ZipColumnsAndValues(receiptRow)
                     ' Received quantities and subsidies stay on the receipt row only, so the
                     ' copies don't count them a second time.
                     If New String() {"ReceivedTce", "SubsidyId", "TotalSubsidies", "ReceivedUnits", "ReceivedWeight"}.Contains(col.Item1.ColumnName) Then Continue For
@@ -448,7 +448,7 @@ Public Class PaymentPricingDataProvider
 
         Dim receiptRow As DataRow = receiptInfo.NewRow
 
-        For Each col As Tuple(Of DataColumn, Object) In Util.ZipColumnsAndValues(subsidyRow)
+        For Each col As Tuple(Of DataColumn, Object) In BusinessObjects.Util.ZipColumnsAndValues(subsidyRow)
             ' Subsidy columns with no matching receipt column are skipped. The required pricing
             ' columns were already added to the subsidy table, so those columns do match.
             If receiptRow.Table.Columns.Contains(col.Item1.ColumnName) Then

@@ -41,14 +41,14 @@ Public Class PricingKey
     Public Shared Function GetUniqueFieldNames(Optional options As PricingKeyOptions = Nothing) As List(Of String)
         If options Is Nothing Then options = New PricingKeyOptions
         Select Case options.PaymentTypeId
-            Case PaymentType.WeightedAverage
+            Case PaymentType.PaymentTypeIndex.WeightedAverage
                 Dim list As New List(Of String)({
                                             FieldNames.PaymentAccountId,
                                             FieldNames.PlantingId,
                                             FieldNames.InwardsReceiptId
                           })
                 Return list
-            Case PaymentType.PriceAverage
+            Case PaymentType.PaymentTypeIndex.PriceAverage
                 Dim list As New List(Of String)({
                                             FieldNames.PaymentAccountId,
                                             FieldNames.PlantingId,
@@ -66,7 +66,7 @@ Public Class PricingKey
     End Function
     Public Function ToArray() As Object()
         Select Case Options.PaymentTypeId
-            Case PaymentType.WeightedAverage
+            Case PaymentType.PaymentTypeIndex.WeightedAverage
                 Return {
                         Me.PaymentAccountId,
                         Me.PlantingId,
@@ -87,13 +87,13 @@ Public Class PricingKey
     ''' the comparing.
     ''' </summary>
     Public Overloads Function Equals(x As PricingKey, y As PricingKey) As Boolean Implements IEqualityComparer(Of PricingKey).Equals
-        If Options.PaymentTypeId = PaymentType.PriceAverage _
+        If Options.PaymentTypeId = PaymentType.PaymentTypeIndex.PriceAverage _
             AndAlso x.FreightChargeTypeId = y.FreightChargeTypeId _
             AndAlso x.PaymentAccountId = y.PaymentAccountId _
             AndAlso x.PlantingId = y.PlantingId _
             Then
             Return True
-        ElseIf Options.PaymentTypeId = PaymentType.WeightedAverage _
+        ElseIf Options.PaymentTypeId = PaymentType.PaymentTypeIndex.WeightedAverage _
             AndAlso x.InwardsReceiptId = y.InwardsReceiptId _
             AndAlso x.PaymentAccountId = y.PaymentAccountId _
             AndAlso x.PlantingId = y.PlantingId _
@@ -115,13 +115,13 @@ Public Class PricingKey
     ''' </summary>
     Public Overloads Function GetHashCode(obj As PricingKey) As Integer Implements IEqualityComparer(Of PricingKey).GetHashCode
         Dim parms As IEnumerable(Of Object) = New Object() {}
-        If Options.PaymentTypeId = PaymentType.PriceAverage Then
+        If Options.PaymentTypeId = PaymentType.PaymentTypeIndex.PriceAverage Then
             parms = {
                      PaymentAccountId,
                      FreightChargeTypeId,
                      PlantingId
                      }
-        ElseIf Options.PaymentTypeId = PaymentType.WeightedAverage Then
+        ElseIf Options.PaymentTypeId = PaymentType.PaymentTypeIndex.WeightedAverage Then
             parms = {
                      InwardsReceiptId,
                      PaymentAccountId,

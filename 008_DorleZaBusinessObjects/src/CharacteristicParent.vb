@@ -1690,6 +1690,8 @@ CharacteristicParentId = @CharacteristicParentId"
         DebitNote = Debit
         CashOnDelorvery = 11 ' value not given by any caller
         SellLine = MasterPurchaseOrder
+        Pack = 12 ' value not given by any caller
+        PurchaseOrderHeader = 13 ' value not given by any caller
     End Enum
 
 End Class

@@ -122,7 +122,44 @@ Public Class ChargeMethod
         Debitedtce = 46
         DebitedCount = 47
         PercentageOfFob = 48
+        ' Payment pool cost-type methods: values not given by any caller.
+        SalesPercentWeighted = 101
+        PerWeightHandler = 102
+        UnitsAndTypesDummy = 103
+        Total = 104
+        PerKilo = 105
+        PackPerKilo = 106
+        PerCarton = 107
+        BinPerCarton = 108
+        FruitPerPackBaseCost = 109
+        FruitPerPackEntirePool = 110
+        GrossSales = 111
+        GrossWeight = 112
+        NetWeight = 113
+        CartonsProduced = 114
+        CartonsProducedAskConfigure = 115
+        GrowerCartonsProduced = 116
+        Coldstore = 117
+        Coldstore82 = 118
+        LocalArrangement = 119 ' value not given by any caller
     End Enum
+
+    ''' <summary>
+    ''' The charge methods as the cost calculators name them (constants, for case labels), valued as the
+    ''' ChargeMethodIndex rows that the purchase order, payment account and sale-related method lists below offer.
+    ''' </summary>
+    Public NotInheritable Class ChargeMethodEnum
+        Public Const PercentGrossWholesale As Integer = ChargeMethodIndex.PercentageOfPurchase
+        Public Const Kilograms As Integer = ChargeMethodIndex.PerKgReceived
+        Public Const Units As Integer = ChargeMethodIndex.PerUnitReceived
+        Public Const Physical As Integer = ChargeMethodIndex.PerPallet
+        Public Const PalletCount As Integer = ChargeMethodIndex.PerCount
+        Public Const PalletTCE As Integer = ChargeMethodIndex.PerTCE
+        Public Const Pallets As Integer = ChargeMethodIndex.PerUnitSold
+        Public Const WeightNett As Integer = ChargeMethodIndex.PerKgSold
+        Public Const WeightTCE As Integer = ChargeMethodIndex.PerTCE
+        Public Const PercentageOfDifferenceBetweenInvoiceTotalAndFob As Integer = ChargeMethodIndex.PercentageOfFob
+    End Class
 
     ''' <summary>
     ''' The charge methods as the service invoice lines name them, valued as their ChargeMethodIndex rows.

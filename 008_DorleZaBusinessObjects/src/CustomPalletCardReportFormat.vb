@@ -16,6 +16,10 @@ Public Class CustomPalletCardReportFormat
         CherriesLocal
         CherriesExport
         FullPlusPacks
+        DisplayWithPacks = FullPlusPacks
+        TalveVik = 5 ' value not given by any caller
+        SelriVelOverflowAllowed = 6 ' value not given by any caller
+        SelriVelOverflowNotAllowed = 7 ' value not given by any caller
     End Enum
 
     Public Const DISPLAY_FIELDNAME As String = "CustomPalletCardReportFormatDescription"

@@ -77,6 +77,13 @@ Public Class CustomerPaymentMethod
         Return New FilterArguments()
     End Function
 
+    ''' <summary>
+    ''' Payment methods for mobile devices.
+    ''' </summary>
+    Public Function FetchDataTableForMobile(ByVal filterArgs As IFilterArguments) As DataTable
+        Return ListAsDataTable(filterArgs)
+    End Function
+
     Protected Overrides Sub mDataTableInit()
         mDataTable = New DataTable
         With mDataTable
@@ -95,6 +102,24 @@ Public Class CustomerPaymentMethod
 
     Public Class FilterArguments
         Inherits BaseFilterArguments
+
+        Public Property Id(Optional ByVal arithOperator As String = "=") As Integer
+            Get
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "CustomerPaymentMethodId", 0)
+            End Get
+            Set(ByVal value As Integer)
+                SetFilter(TABLE_NAME, "CustomerPaymentMethodId", DbType.Int32, value, arithOperator)
+            End Set
+        End Property
+
+        Public Property DeletedDate(Optional ByVal arithOperator As String = "=") As DateTime
+            Get
+                Return GetFilterValue(Of DateTime)(TABLE_NAME, "DeletedDate", Nothing)
+            End Get
+            Set(ByVal value As DateTime)
+                SetFilter(TABLE_NAME, "DeletedDate", DbType.DateTime, value, arithOperator)
+            End Set
+        End Property
 
     End Class
 

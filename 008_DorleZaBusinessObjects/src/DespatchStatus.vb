@@ -41,6 +41,10 @@ Public Class DespatchStatus
     Private Const LIST_SQL As String = "SELECT DespatchStatusID, DespatchStatusDescription As [Despatch Status Description] FROM [dbo].[DespatchStatus]"
     Private Const LIST_SQL_ORDER_BY As String = " ORDER BY DespatchStatusDescription"
 
+    Public Enum DespatchStatusIndex
+        Invalid = 5 ' value not given by any caller (3 is Loaded, 4 is Despatch.DespatchStatusList.Closed)
+    End Enum
+
 
 #Region " Generated Properies and Method for Class"
 

@@ -17,6 +17,8 @@ Public Class EmptyContainerTransactionType
         ReturnEmpty
         ReturnFull
         WriteOff
+        Issue = 5 ' value not given by any caller
+        Receipt = 6 ' value not given by any caller
     End Enum
 
 #Region " Class Contructors "

@@ -21,6 +21,11 @@ Partial Public Class Facility
     ''' here does not change them.
     ''' </summary>
     Public Const TABLE_NAME As String = "[dbo].[Facility]"
+
+    ''' <summary>A pallet returned at the dock door has no facility (-1), as StockReturnHelper tests.</summary>
+    Public Enum DockdoorFacilityIndex
+        Dockdoor = -1
+    End Enum
 #End Region
 
 #Region "Custom member variables and objects "

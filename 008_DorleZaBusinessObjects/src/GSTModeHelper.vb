@@ -16,6 +16,19 @@ Public NotInheritable Class GSTModeHelper
         Customer = 2
         Product = 3
         Inclusive = Application
+        Forced20PCT = Application
+        Normal = Customer
+        ExemptPrimaryProduce = Customer
+        ExemptPrimaryAndValueAdded = Product
+        ItemGSTModel = Product
+        Categories = Product
+        Forced0PCT = None
+        NoGst = None
+        NeverApplyGST = None
+        Disabled = None
+        ExcludeGstInTotalsAndGstLinesHidden = None
+        SpecificAccount = 4 ' value not given by any caller
+        AllChargesGstFree = 5 ' value not given by any caller
     End Enum
 
     Private Sub New()

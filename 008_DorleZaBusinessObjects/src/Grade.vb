@@ -2034,6 +2034,12 @@ Public Class Grade
         End Set
     End Property
 
+    Public ReadOnly Property GradeDescription() As String
+        Get
+            Return Me.DescriptionField
+        End Get
+    End Property
+
     Public Overrides Function FetchListForComboControl() As DataTable Implements ICharacteristicType.FetchListForComboControl
         Return FetchListForComboControl(New FilterArguments)
     End Function

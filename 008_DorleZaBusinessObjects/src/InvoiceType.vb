@@ -44,6 +44,15 @@ Public Class InvoiceType
         PurchaseOrderGroup = 7
         DebitNote = 9
         PaymentAdvice = 11
+        SalesCredit = CreditNote
+        SelfBilledPayment = Bcti
+        GrowerPayment = 10 ' as Util.InvoiceType.GrowerPaymentInvoice
+        ' Values not given by any caller, the same as in Util.InvoiceType.
+        RestockingFee = 12
+        FreightCharge = 13
+        StatementInvoice = 14
+        LabourChargeInvoice = 15
+        LabourPayment = 16
     End Enum
 
 #Region " Table Definition "

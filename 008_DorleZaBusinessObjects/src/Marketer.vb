@@ -123,6 +123,12 @@ Public Class Marketer
             mDataRow(DISPLAY_FIELDNAME) = Trim(Value)
         End Set
     End Property
+
+    Public ReadOnly Property MarketerDescription() As String
+        Get
+            Return Me.DescriptionField
+        End Get
+    End Property
     <DisplayName("Deleted Date")>
     <RadPropertyKey(TABLE_NAME, "DeletedDate")>
     <DisplayFormat(DataFormatString:="{0:dd/MM/yy}")>

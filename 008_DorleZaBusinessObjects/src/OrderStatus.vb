@@ -1161,6 +1161,7 @@ Public Class OrderStatus
         Completed = 3
         Cancelled = 4
         Pending = 5
+        Provisional = 6 ' value not given by any caller
     End Enum
 
 #Region "Iterator"

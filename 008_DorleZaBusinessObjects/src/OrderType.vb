@@ -17,6 +17,7 @@ Public Class OrderType
 
     Public Const ClassNameToText As String = "Order Type"
     Public Const TABLE_NAME As String = "[dbo].[OrderType]"
+    Public Const STOCKSUPPMENT As Integer = 15 ' value not given by any caller
     ''' <summary>
     ''' The description column is aliased to "Order Type Description" for grid headers, so code
     ''' reading this list must use the alias.
@@ -1283,6 +1284,8 @@ Public Class OrderType
         Stock = 11 ' value not given by any caller
         Purchase = 12 ' value not given by any caller
         Internal = 13 ' value not given by any caller
+        SalesOrder = Sale
+        ColourPacking = 14 ' value not given by any caller
     End Enum
 
 #End Region

@@ -1197,6 +1197,8 @@ Public Class OrderUnitType
         Pack = 3
         MixCount = 4
         Box = Pack
+        Trays = Pack
         Pallet = DorleZa.Interfaces.DorleZaConstants.OrderUnitTypeIndex.Pallets
+        Both = 13 ' value not given by any caller
     End Enum
 End Class

@@ -350,6 +350,12 @@ Public Class PackType
         End Set
     End Property
 
+    Public ReadOnly Property PackTypeDescription() As String
+        Get
+            Return Me.DescriptionField
+        End Get
+    End Property
+
     <RadPropertyKey(TABLE_NAME, FieldNames.DeletedDate)> _
     <DisplayFormat(DataFormatString:="{0:dd/MM/yy}")> _
     <DisplayName("Deleted Date")> _

@@ -1132,6 +1132,27 @@ Public Class PackoutReportFormat
         Rice = 17
         BelraNorVic = 18
         AvocadoEvtaTor = 19
+        AvocadoElviriaBrasaZaquash = BrasaZaquash
+        Lanlebex = PackingStation
+        ObvaroOverpack = Overpack
+        DalvatroStandardReport = DalvaTroStandard
+        ' Values 20 on: value not given by any caller
+        NewZealandFruit = 20
+        NormerixLiteSpreadsheet = 21
+        CYNETEC = 22
+        FensaLinPackaging = 23
+        BelneFen = 24
+        BelvarexPackaging = 25
+        DalvatroVelralin = 26
+        ANT = 27
+        ObvoToRun = 28
+        EVRETO = 29
+        ASP = 30
+        ANTComponents = 31
+        GaltatiaFreshPack = 32
+        DalvatroPalletGangReport = 33
+        NewZealand = NewZealandFruit
+        DefaultPackoutReport = NormerixLiteSpreadsheet
     End Enum
 #End Region
 

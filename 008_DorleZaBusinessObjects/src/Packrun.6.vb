@@ -286,6 +286,12 @@ Partial Public Class Packrun
         End Set
     End Property
 
+    Public ReadOnly Property PackrunCode() As String
+        Get
+            Return Me.DescriptionField
+        End Get
+    End Property
+
     Public Overrides Function FetchListForComboControl() As DataTable Implements ICharacteristicType.FetchListForComboControl
         ' A default filter is used, so the combo list is built with no extra criteria from this
         ' record.

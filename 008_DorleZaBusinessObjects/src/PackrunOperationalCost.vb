@@ -15,6 +15,8 @@ Public Class PackrunOperationalCost
     Public Const ClassNameToText As String = "Packrun Operational Cost"
     Public Const TABLE_NAME As String = "[dbo].[PackrunOperationalCost]"
 
+    Public SkipZeroQuantityValidation As Boolean
+
 #Region " Class Contructors "
 
     Public Sub New()
@@ -99,6 +101,15 @@ Public Class PackrunOperationalCost
         End Set
     End Property
 
+    Public Property VendorId As Integer
+        Get
+            Return CType(mDataRow("VendorId"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            mDataRow("VendorId") = value
+        End Set
+    End Property
+
     Public Property Exported As Boolean
         Get
             Return CType(mDataRow("Exported"), Boolean)
@@ -137,6 +148,7 @@ Public Class PackrunOperationalCost
             .Columns.Add(New DataColumn("Quantity", GetType(Decimal)) With {.DefaultValue = 0D})
             .Columns.Add(New DataColumn("Rate", GetType(Decimal)) With {.DefaultValue = 0D})
             .Columns.Add(New DataColumn("GstApplicable", GetType(Boolean)) With {.DefaultValue = False})
+            .Columns.Add(New DataColumn("VendorId", GetType(Integer)) With {.DefaultValue = -1})
             .Columns.Add(New DataColumn("Exported", GetType(Boolean)) With {.DefaultValue = False})
             .Columns.Add(New DataColumn("DeletedDate", GetType(DateTime)) With {.DefaultValue = Torvovia.Interfaces.Constants.EmptyDateValue})
             .Columns.Add(New DataColumn("CreatedDateTime", GetType(DateTime)))
@@ -237,6 +249,37 @@ Public Class PackrunOperationalCost
                 SetFilter(TABLE_NAME, "Rate", DbType.Decimal, value, arithOperator)
             End Set
         End Property
+
+        Public Property PackrunIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
+            Get
+                Return GetFilterValue(Of List(Of Integer))(TABLE_NAME, "PackrunIds", New List(Of Integer))
+            End Get
+            Set(ByVal value As List(Of Integer))
+                SetFilter(TABLE_NAME, "PackrunId", DbType.Int32, value, arithOperator, "PackrunIds", "PackrunIds")
+            End Set
+        End Property
+
+        Public Property Ids(Optional ByVal arithOperator As String = "=") As List(Of Integer)
+            Get
+                Return GetFilterValue(Of List(Of Integer))(TABLE_NAME, "PackrunOperationalCostId", New List(Of Integer))
+            End Get
+            Set(ByVal value As List(Of Integer))
+                SetFilter(TABLE_NAME, "PackrunOperationalCostId", DbType.Int32, value, arithOperator)
+            End Set
+        End Property
+
+        Public Property Exported(Optional ByVal arithOperator As String = "=") As Boolean
+            Get
+                Return GetFilterValue(Of Boolean)(TABLE_NAME, "Exported", False)
+            End Get
+            Set(ByVal value As Boolean)
+                SetFilter(TABLE_NAME, "Exported", DbType.Boolean, value, arithOperator)
+            End Set
+        End Property
+
+        Public Sub CreatedDateTimeRangeSet(ByVal fromDate As Date, ByVal toDate As Date)
+            SetDateRange(TABLE_NAME, "CreatedDateTime", fromDate, toDate)
+        End Sub
 
     End Class
 

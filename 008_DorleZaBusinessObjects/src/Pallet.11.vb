@@ -95,7 +95,8 @@ Partial Public Class Pallet
       Optional packagingMaterialTransType As DorleZaConstants.TransTypeIndex = DorleZaConstants.TransTypeIndex.TransferToNewPallet,
       Optional overridePackedStatusValidation As Boolean = True,
       Optional overrideFacilityValidation As Boolean = False,
-      Optional overrideFullStatusValidation As Boolean = False) As IMethodResult
+      Optional overrideFullStatusValidation As Boolean = False,
+      Optional skipQuantityValidation As Boolean = False) As IMethodResult
 
         Dim packToMove As New Pack(mSysArgs, myDbTransaction)
 
@@ -152,7 +153,7 @@ Partial Public Class Pallet
             ' transaction and drop the cache; errmsg carries the reason out.
             If Not MovePacksToPallet(nPalletNumber, nPackNumbers,
                              errmsg, myDbTransaction, Nothing, , isPartTip, packagingMaterialTransType,
-                             overridePackedStatusValidation:=overridePackedStatusValidation, overrideFacilityValidation:=overrideFacilityValidation, overrideFullStatusValidation:=overrideFullStatusValidation) Then Throw New Exception(errmsg)
+                             overridePackedStatusValidation:=overridePackedStatusValidation, overrideFacilityValidation:=overrideFacilityValidation, overrideFullStatusValidation:=overrideFullStatusValidation, skipQuantityValidation:=skipQuantityValidation) Then Throw New Exception(errmsg)
 
             If hasOwnTrans Then
                 myDbTransaction.Commit()

@@ -65,7 +65,7 @@ Partial Public Class Pallet
 
   '   Dev50229
   Public Function FetchTippedPalletDisplay(args As FilterArguments _
-                                         , tippedWeightFromProduct As Boolean) As DataTable
+                                         , Optional tippedWeightFromProduct As Boolean = False) As DataTable
 
 
     ' With tippedWeightFromProduct, Pack Weight sums the pallet product's weight once per joined

@@ -49,6 +49,12 @@ Partial Public Class Pallet
         End Set
     End Property
 
+    Public ReadOnly Property PalletNumber() As String
+        Get
+            Return Me.LookupField
+        End Get
+    End Property
+
 
     Public Overrides Property ConcurTimeStamp() As Byte()
         Get

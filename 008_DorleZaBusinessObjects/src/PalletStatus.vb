@@ -258,6 +258,7 @@ Partial Public Class PalletStatus
         PartialDispatched = 17 ' as DorleZaConstants.PalletStatusIndex.PartDispatch
         DespatchedInProgress = 22 'value not given by any caller
         DespatchBaled = 23 'value not given by any caller
+        AwaitingShippingInfo = 24 'value not given by any caller
     End Enum
 
     ''' <summary>PalletStatusIndex under the names that some callers use.</summary>

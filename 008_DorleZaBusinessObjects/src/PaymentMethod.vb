@@ -1629,6 +1629,9 @@ Public Class PaymentMethod
         Kg = 2
         Unit = 3
         Tonnes = 4
+        QuantityWeight = 5 ' value not given by any caller
+        UnitPacking = 6 ' value not given by any caller
+        PackrunPacking = 7 ' value not given by any caller
     End Enum
 
 #End Region

@@ -1158,6 +1158,7 @@ Public Class PaymentPoolPivotOption
 				Level	'12	Level
 				Packrun	'13	Packrun
             PalletType = 14
+            Size = ProductSize
 
 	End Enum
 End Class

@@ -1915,6 +1915,7 @@ Public Overrides Property ConcurTimeStamp() As Byte()
     NotApplicable = -1
     Unprocessed = 1
     Processed = 2
+    Approved = 3 ' value not given by any caller
   End Enum
 #End Region ' Public enum statement
 

@@ -1267,6 +1267,10 @@ Public Class PaymentType
         NotApplicable = -1
         BinAdvance = 1
         Progress = 2
+        Received = BinAdvance
+        Sold = Progress
+        WeightedAverage = 3 ' value not given by any caller
+        PriceAverage = 4 ' value not given by any caller
     End Enum
 #End Region
 

@@ -25,6 +25,7 @@ Public Class PrinterType
 		Cloud
         TcpIp
         EvdaNia
+        iStar_Local = TcpIp
 	End Enum
 
 

@@ -93,6 +93,20 @@ Public Class PrintingAreaCustomDisplayModeMapping
         Return RecordCount(ParentFilterArguments("PrintingAreaCustomDisplayModeMappingFieldNameId", value, deletedDate))
     End Function
 
+    ''' <summary>
+    ''' The field names mapped to the display mode; each row also carries the mode's
+    ''' AllowMultipleQuantities.
+    ''' </summary>
+    Public Function CreateMappingDataTable(ByVal sysArgs As ISystemArguments, ByVal displayModeId As Integer) As DataTable
+        Dim db = CType(sysArgs, SystemArguments).Db
+        Dim cmd As DbCommand = db.GetSqlStringCommand("SELECT f.FieldName, m.AllowMultipleQuantities FROM [dbo].[PrintingAreaCustomDisplayModeMapping] mp " &
+            "INNER JOIN [dbo].[PrintingAreaCustomDisplayModeMappingFieldName] f ON f.PrintingAreaCustomDisplayModeMappingFieldNameId = mp.PrintingAreaCustomDisplayModeMappingFieldNameId " &
+            "INNER JOIN [dbo].[PrintingAreaCustomDisplayMode] m ON m.PrintingAreaCustomDisplayModeId = mp.PrintingAreaCustomDisplayModeId " &
+            "WHERE mp.PrintingAreaCustomDisplayModeId = @DisplayModeId AND mp.DeletedDate >= GETDATE()")
+        db.AddInParameter(cmd, "DisplayModeId", DbType.Int32, displayModeId)
+        Return Torvovia.Core.Data.ExecuteDataTable(sysArgs, mDbTransaction, cmd)
+    End Function
+
     Protected Overrides Sub mDataTableInit()
         mDataTable = New DataTable
         With mDataTable

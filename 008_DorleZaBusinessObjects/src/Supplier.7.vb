@@ -21,6 +21,12 @@ Partial Public Class Supplier
         End Set
     End Property
 
+    Public ReadOnly Property SupplierDescription() As String
+        Get
+            Return Me.DescriptionField
+        End Get
+    End Property
+
     ''' <summary>
     ''' Opens record for a given Id. Overrides the base method, as for comboSupplier controls the text
     ''' to is left display unchanged if it fails to find a record and this is not acceptable.

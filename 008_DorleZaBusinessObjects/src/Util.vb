@@ -64,6 +64,16 @@ Public Class Util
         DebitInvoice
         GrowerPaymentInvoice
         PaymentAdvice
+        None = Undefined
+        SalesCredit = CreditInvoice
+        SelfBilledPayment = BuyerCreatedTaxInvoice
+        GrowerPayment = GrowerPaymentInvoice
+        ' Values not given by any caller, the same as in InvoiceType.InvoiceTypeIndex.
+        RestockingFee = 12
+        FreightCharge = 13
+        StatementInvoice = 14
+        LabourChargeInvoice = 15
+        LabourPayment = 16
     End Enum
 
     Enum ScheduleTaskFrequency As Integer
@@ -86,6 +96,7 @@ Public Class Util
         DebitInvoice
         PaymentAdvice
         BuyerCreatedTaxInvoice
+        Order = OrderDocument
     End Enum
 
     Enum PackRunReportType

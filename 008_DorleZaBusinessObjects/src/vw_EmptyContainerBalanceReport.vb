@@ -103,7 +103,7 @@ Imports System.ComponentModel
   ''' The transaction is kept and handed to every Data call, so reads run inside the caller's
   ''' transaction. This class never commits, rolls back or disposes it; the caller owns it.
   ''' </summary>
-  Public Sub New(ByVal sysArgs As ISystemArguments, ByVal transaction As DbTransaction)
+  Public Sub New(ByVal sysArgs As ISystemArguments, Optional ByVal transaction As DbTransaction = Nothing)
     mSysArgs = sysArgs
     mdbTransaction = transaction
   End Sub

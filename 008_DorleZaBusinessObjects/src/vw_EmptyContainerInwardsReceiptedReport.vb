@@ -206,7 +206,7 @@ Public Class vw_EmptyContainerInwardsReceiptedReport
     ''' <summary>
     ''' Both values are kept and reused by every ListAsDataTable call on this instance.
     ''' </summary>
-    Public Sub New(ByVal sysArgs As ISystemArguments, ByVal transaction As Common.DbTransaction)
+    Public Sub New(ByVal sysArgs As ISystemArguments, Optional ByVal transaction As Common.DbTransaction = Nothing)
         mSysArgs = sysArgs
         mdbTransaction = transaction
     End Sub

@@ -123,7 +123,7 @@ Public Class vw_EmptyContainerTransactionReport
     ''' Stores the system arguments and transaction that every ListAsDataTable call uses.
     ''' Neither value is checked here.
     ''' </summary>
-    Public Sub New(sysArgs As ISystemArguments, transaction As DbTransaction)
+    Public Sub New(sysArgs As ISystemArguments, Optional transaction As DbTransaction = Nothing)
         mSysArgs = sysArgs
         mdbTransaction = transaction
     End Sub

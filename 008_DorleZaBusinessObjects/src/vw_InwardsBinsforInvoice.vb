@@ -230,7 +230,7 @@ Public Class vw_InwardsBinsforInvoice
         End Try
     End Function
 
-    Public Sub New(ByVal sysArgs As ISystemArguments, ByVal transaction As DbTransaction)
+    Public Sub New(ByVal sysArgs As ISystemArguments, Optional ByVal transaction As DbTransaction = Nothing)
         Me.mSysArgs = sysArgs
         Me.mdbTransaction = transaction
     End Sub

@@ -235,7 +235,7 @@ Public Class vw_PackrunInvoiceThroughputTippedPallet
     ''' are passed unchanged to CreateCommand and ExecuteDataTable, so the read runs under the
     ''' caller's transaction. This class never commits, rolls back or disposes it.
     ''' </summary>
-    Public Sub New(ByVal sysArgs As ISystemArguments, ByVal transaction As DbTransaction)
+    Public Sub New(ByVal sysArgs As ISystemArguments, Optional ByVal transaction As DbTransaction = Nothing)
         mSysArgs = sysArgs
         mdbTransaction = transaction
     End Sub

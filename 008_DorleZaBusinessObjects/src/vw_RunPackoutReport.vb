@@ -225,7 +225,7 @@ Public Class vw_RunPackoutReport
     ''' Both arguments are stored and reused for every query this instance runs. The transaction
     ''' is passed unchanged to Data.CreateCommand and Data.ExecuteDataTable.
     ''' </summary>
-    Public Sub New(ByVal sysArgs As Torvovia.Interfaces.ISystemArguments, ByVal transaction As System.Data.Common.DbTransaction)
+    Public Sub New(ByVal sysArgs As Torvovia.Interfaces.ISystemArguments, Optional ByVal transaction As System.Data.Common.DbTransaction = Nothing)
         mSysArgs = sysArgs
         mdbTransaction = transaction
     End Sub

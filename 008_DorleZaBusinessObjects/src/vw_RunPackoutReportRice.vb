@@ -1165,7 +1165,7 @@ Imports System.ComponentModel
     ''' The system arguments and transaction given here serve every ListAsDataTable call on this
     ''' instance. To query under a different transaction, create a new instance.
     ''' </summary>
-    Public Sub New(ByVal sysArgs As ISystemArguments, ByVal transaction As Common.DbTransaction)
+    Public Sub New(ByVal sysArgs As ISystemArguments, Optional ByVal transaction As Common.DbTransaction = Nothing)
         mSysArgs = sysArgs
         mdbTransaction = transaction
     End Sub

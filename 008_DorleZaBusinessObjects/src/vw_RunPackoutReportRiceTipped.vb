@@ -173,7 +173,7 @@ Public Class vw_RunPackoutReportRiceTipped
     ''' Both values are stored as given and used unchanged by every ListAsDataTable call made on
     ''' this instance.
     ''' </summary>
-    Public Sub New(ByVal sysArgs As ISystemArguments, ByVal transaction As System.Data.Common.DbTransaction)
+    Public Sub New(ByVal sysArgs As ISystemArguments, Optional ByVal transaction As System.Data.Common.DbTransaction = Nothing)
         MyBase.New()
 
         mSysArgs = sysArgs

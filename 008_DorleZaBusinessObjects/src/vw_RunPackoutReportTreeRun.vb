@@ -1043,7 +1043,7 @@ Public Class vw_RunPackoutReportTreeRun
     ''' <summary>
     ''' Both arguments are stored as given and used by every ListAsDataTable call on this instance.
     ''' </summary>
-    Public Sub New(ByVal sysArgs As ISystemArguments, ByVal transaction As DbTransaction)
+    Public Sub New(ByVal sysArgs As ISystemArguments, Optional ByVal transaction As DbTransaction = Nothing)
         Me.mSysArgs = sysArgs
         Me.mdbTransaction = transaction
     End Sub

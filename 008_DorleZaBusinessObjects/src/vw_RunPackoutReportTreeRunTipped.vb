@@ -723,7 +723,7 @@ Public Class vw_RunPackoutReportTreeRunTipped
     ''' Stores both arguments exactly as given, with no checks. Every later ListAsDataTable call
     ''' on this instance reuses them, which ties the instance to this one transaction.
     ''' </summary>
-    Public Sub New(ByVal sysArgs As ISystemArguments, ByVal transaction As System.Data.Common.DbTransaction)
+    Public Sub New(ByVal sysArgs As ISystemArguments, Optional ByVal transaction As System.Data.Common.DbTransaction = Nothing)
         mSysArgs = sysArgs
         mdbTransaction = transaction
     End Sub

@@ -229,7 +229,7 @@ Public Class vw_RunPackoutSummaryReport
     ''' <summary>
     ''' Initialise this class.
     ''' </summary>
-    Public Sub New(ByVal sysArgs As ISystemArguments, ByVal transaction As System.Data.Common.DbTransaction)
+    Public Sub New(ByVal sysArgs As ISystemArguments, Optional ByVal transaction As System.Data.Common.DbTransaction = Nothing)
         ' Both arguments are stored as given. Every query this instance runs uses them.
         mSysArgs = sysArgs
         mdbTransaction = transaction

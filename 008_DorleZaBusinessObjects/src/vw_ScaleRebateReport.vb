@@ -386,7 +386,7 @@ Public Class vw_ScaleRebateReport
     ''' <summary>
     ''' Both arguments are stored and passed to every command this instance creates and executes.
     ''' </summary>
-    Public Sub New(ByVal sysArgs As Torvovia.Interfaces.ISystemArguments, ByVal transaction As System.Data.Common.DbTransaction)
+    Public Sub New(ByVal sysArgs As Torvovia.Interfaces.ISystemArguments, Optional ByVal transaction As System.Data.Common.DbTransaction = Nothing)
         mSysArgs = sysArgs
         mdbTransaction = transaction
     End Sub

@@ -318,12 +318,12 @@ Public Class ALDIPurchaseOrderImport
                     .AddNew()
 
                     .CustomerId = customerId
-                    .OrderTypeId = OrderType.PurchaseOrder
+                    .OrderTypeId = OrderType.OrderTypeIndex.Sale
                     .OrderNumber = "***NEW***"
                     .PoNumber = Header.PONumber
 
                     '' If use pending status set the order status as pending
-                    .OrderStatusId = If(_useAldiPendingOrderStatus, OrderStatus.Pending, OrderStatus.New)
+                    .OrderStatusId = If(_useAldiPendingOrderStatus, OrderStatus.OrderStatusIndex.Pending, OrderStatus.OrderStatusIndex.Current)
                     ''varsion number of the po
                     .VersionNo = CInt(Header.POVersion)
                     .OrderDate = Header.OrderDate
@@ -483,7 +483,7 @@ Public Class ALDIPurchaseOrderImport
                     ' change only when processOrderUpdate is True, as ProcessPendingOrderLines
                     ' passes it.
                     If _usePendingOrderStatus AndAlso Not processOrderUpdate Then
-                        .OrderStatusId = OrderStatus.Pending
+                        .OrderStatusId = OrderStatus.OrderStatusIndex.Pending
                     Else
                         .CustomerId = customerId
                         .VersionNo = CInt(Header.POVersion)
@@ -492,7 +492,7 @@ Public Class ALDIPurchaseOrderImport
                         .ExchangeRate = CDec(If(Header.FXRate = 0, 1, Header.FXRate))
                         .RequiredDate = Header.RequiredByDate
                         .Comment = Header.Comment
-                        .OrderStatusId = OrderStatus.New
+                        .OrderStatusId = OrderStatus.OrderStatusIndex.Current
                     End If
 
                     result = .SaveRecord(False)
@@ -560,9 +560,9 @@ Public Class ALDIPurchaseOrderImport
                 productCode = String.Format("{0} - {1}", lineProduct.ProductCode, lineProduct.ProductDescription)
 
                 Dim pendingOrderLine As New PendingPurchaseOrderLines(mSysArgs, tran)
-                ' The Delivery setting prices by the order date; any other setting prices by the
+                ' The OrderDate setting prices by the order date; any other setting prices by the
                 ' required-by date.
-                If Registry.AppReg(mSysArgs).ProductPricingDateFormat = ProductPricingDateFormat.Delivery Then
+                If Registry.AppReg(mSysArgs).ProductPricingDateFormat = ProductPricingDate.ProductPricingDateIndex.OrderDate Then
                     priceDate = Header.OrderDate
                 Else
                     priceDate = Header.RequiredByDate
@@ -679,9 +679,9 @@ Public Class ALDIPurchaseOrderImport
 
             Dim dispatchDate As Date
             'Fetch Dispatch date
-            If salesOrder.OrderTypeId = OrderType.PurchaseOrder Then
+            If salesOrder.OrderTypeId = OrderType.OrderTypeIndex.Sale Then
                 dispatchDate = CalulateDispatchDate(facilityItem, entityAddressId, salesOrder.Customer.RegionId, salesOrder.RequiredDate, entityAddressTransportCompanyId, tran)
-            ElseIf salesOrder.OrderTypeId = OrderType.ReturnOrder Then
+            ElseIf salesOrder.OrderTypeId = OrderType.OrderTypeIndex.ReturnOrder Then
                 dispatchDate = CalulateDispatchDate(facilityItem, entityAddressId, salesOrder.Facility.RegionId, salesOrder.RequiredDate, entityAddressTransportCompanyId, tran)
             End If
 
@@ -1039,7 +1039,7 @@ Public Class ALDIPurchaseOrderImport
                 If Not result.Result = IMethodResult.MethodResultStatus.Successful Then Return New MethodResult(IMethodResult.MethodResultStatus.Failed, String.Format("Error updating Order Lines: {0}", result.ErrorMessage))
 
                 Dim productLine As New OrderLine(mSysArgs, tran)
-                If Registry.AppReg(mSysArgs).ProductPricingDateFormat = ProductPricingDateFormat.Delivery Then
+                If Registry.AppReg(mSysArgs).ProductPricingDateFormat = ProductPricingDate.ProductPricingDateIndex.OrderDate Then
                     priceDate = Header.OrderDate
                 Else
                     priceDate = Header.RequiredByDate

@@ -50,7 +50,7 @@ Public Class AlternatePalletNumberImport
                 fa.FilterParameters.Where(Function(p) p.FieldName = ImportFieldNames.PalletNumber).FirstOrDefault.WhereCondition = "RIGHT(Pallet.PalletNumber, 10) = @PalletNumber"
             End If
             pallet = New Pallet(SysArgs, Transaction)
-            Using cmd As DbCommand = SysArgs.Db.CreateCommand(Transaction, pallet.GetOpenRecordSelect() & Torvovia.Core.Data.CreateWhereFromArrayList(fa))
+            Using cmd As DbCommand = SysArgs.Db.GetSqlStringCommand(pallet.GetOpenRecordSelect() & Torvovia.Core.Data.CreateWhereFromArrayList(fa))
                 SysArgs.Db.AddInParameter(cmd, "@PalletNumber", DbType.String, palletNumber)
                 If Not pallet.OpenRecordByCommand(cmd).IsSuccessful Then
                     WriteToLog($"Unable to locate pallet {palletNumber}.")

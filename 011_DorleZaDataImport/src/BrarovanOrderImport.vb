@@ -235,7 +235,7 @@ Public Class BrarovanOrderImport
             With importOrder
                 .AddNew()
                 .CustomerId = _customerId
-                .OrderTypeId = BusinessObjects.OrderType.OrderTypeName.FruitSales
+                .OrderTypeId = BusinessObjects.OrderType.OrderTypeIndex.Sale
                 .OrderNumber = "***NEW***"
                 .PoNumber = poNumberString
                 ' A non-numeric version makes CInt throw, which the Catch returns as Fail.
@@ -319,7 +319,7 @@ Public Class BrarovanOrderImport
                 Throw New Exception($"Could not cancel order with PO Number {poNumberString} - {recordResult.ErrorMessage}")
             End If
 
-            If importOrder.OrderStatusId = BusinessObjects.OrderStatus.OrderStatusName.Complete Then
+            If importOrder.OrderStatusId = BusinessObjects.OrderStatus.OrderStatusIndex.Completed Then
                 Throw New Exception($"Order with PO Number {poNumberString} is complete and cannot be cancelled.")
             End If
 
@@ -328,7 +328,7 @@ Public Class BrarovanOrderImport
             End If
 
             With importOrder
-                .OrderStatusId = BusinessObjects.OrderStatus.OrderStatusName.Cancelled
+                .OrderStatusId = BusinessObjects.OrderStatus.OrderStatusIndex.Cancelled
                 .VersionNo = CInt(versionNumberString)
                 .ImportedFromFile = True
                 .ImportFileName = _fileName
@@ -556,7 +556,7 @@ Public Class BrarovanOrderImport
                 .DespatchRef = order.GetNextDespatchRef(-1)
                 .DespatchDate = order.OrderDate
                 .OrderId = CInt(order.ID)
-                .DespatchStatusId = BusinessObjects.DespatchStatus.DespatchStatusName.Collected
+                .DespatchStatusId = BusinessObjects.Despatch.DespatchStatusList.Collected
                 .ConsignmentNo = String.Empty
                 .ConsignmentRequiresUpdate = False
                 .Truck = String.Empty
@@ -611,7 +611,7 @@ Public Class BrarovanOrderImport
             .OrderId = orderId
             .ProductId = productId
             .Quantity = quantity
-            .OrderUnitTypeId = BusinessObjects.OrderUnitType.OrderUnitTypeName.TrayOrUnit
+            .OrderUnitTypeId = BusinessObjects.OrderUnitType.OrderUnitTypeIndex.TrayOrUnit
             .PricePerUnit = pricePerUnit
             .Amount = amount
             .DespatchId = -1

@@ -11,7 +11,7 @@ Public Class CustomFileImportFactory
     ''' </summary>
     Public Shared Function GetImporterInstance(sysArgs As ISystemArguments, importerId As CustomFileFormatImportMethod.CustomFileFormatImportMethodIndex, Optional tran As DbClient.DbTransaction = Nothing) As ICustomFileImport
         Select Case importerId
-            Case CustomFileFormatImportMethod.CustomFileFormatImportMethodIndex.AlternatePalletNumberImport
+            Case CustomFileFormatImportMethod.CustomFileFormatImportMethodIndex.AlternatePalletNumberUpdate
                 Return New AlternatePalletNumberImport(sysArgs, tran)
             Case CustomFileFormatImportMethod.CustomFileFormatImportMethodIndex.PaymentAccountSubsidyImport
                 Return New PaymentAccountSubsidyImport(sysArgs, tran)
@@ -33,7 +33,7 @@ Public Class CustomFileImportFactory
     Public Shared Function GetImporterIdFromImporterInstance(importer As ICustomFileImport)
         Select Case importer.GetType
             Case GetType(AlternatePalletNumberImport)
-                Return CustomFileFormatImportMethod.CustomFileFormatImportMethodIndex.AlternatePalletNumberImport
+                Return CustomFileFormatImportMethod.CustomFileFormatImportMethodIndex.AlternatePalletNumberUpdate
             Case GetType(PaymentAccountSubsidyImport)
                 Return CustomFileFormatImportMethod.CustomFileFormatImportMethodIndex.PaymentAccountSubsidyImport
             Case GetType(InwardsReceiptImport)

@@ -268,7 +268,7 @@ Public Class CustomerFileImporter
 
         Dim columnIndex As Integer = 0
         Dim repeatedCount As Integer = 1
-        LoadDataForRepeatingColumnSections(lineData, _entityData, EntityFields, columnIndex, EntityColumnCount, repeatedCount)
+        LoadDataForRepeatingColumnSections(lineData, _entityData, EntityFields, columnIndex, EntityColumnCount, repeatedCount, Nothing)
 
     End Sub
 

@@ -16,6 +16,10 @@ Public Class CustomerPricingImporter
     Private Const PRECISION_FACTOR As Integer = 3
     Private Const SheetName As String = "Contracts"
 
+    Public Enum ImportFileFormats
+        Cmm = 1 ' value not given by any caller
+    End Enum
+
     Private Enum DataFields
         ProductCode = 0
         CaseCost = 15
@@ -213,11 +217,13 @@ Public Class CustomerPricingImporter
         Do
             With pricingPeriod
                 ' An existing period with this start date is reused. Otherwise a new one is saved.
-                If Not pricingPeriod.OpenRecordWithProperties(New CustomerPricingPeriod.FilterArguments().StartDate.Eq(startPeriod)).Result = MethodResultStatus.Success Then
+                Dim periodFa As New CustomerPricingPeriod.FilterArguments()
+                periodFa.StartDate("=") = startPeriod
+                If Not pricingPeriod.OpenRecordWithProperties(periodFa, Nothing).Result = MethodResultStatus.Success Then
 
                     ' need to add period
                     pricingPeriod.AddNew()
-                    pricingPeriod.PricingPeriodTypeId = CustomerPricingPeriod.PricingPeriodType.Day
+                    pricingPeriod.PricingPeriodTypeId = PricingPeriodType.PricingPeriodTypeIndex.Day
                     pricingPeriod.StartDate = startPeriod.StartOfDay
                     pricingPeriod.EndDate = startPeriod.EndOfDay
                     pricingPeriod.SaveRecord()
@@ -242,11 +248,11 @@ Public Class CustomerPricingImporter
         ' every row in that group is skipped.
         For Each rowGroup In _fileData.AsEnumerable().GroupBy(Function(x) x(DataFields.Region))
             Dim regionFa As Region.FilterArguments = New Region.FilterArguments()
-            regionFa.RegionDescription.Eq(CStr(rowGroup.ElementAt(0)(DataFields.Region)))
+            regionFa.RegionDescription("=") = CStr(rowGroup.ElementAt(0)(DataFields.Region))
             Dim regionItem As Region = New Region(_sysArgs, _dbTrans)
             Dim mrRegion As IMethodResult = regionItem.OpenRecordByFilterArguments(regionFa)
             If Not mrRegion.Result = MethodResultStatus.Success Then
-                RaiseEvent ImportError(New MethodResult(MethodResultStatus.FailNotFound, "Could not find Region " & rowGroup.ElementAt(0)(DataFields.Region)))
+                RaiseEvent ImportError(New MethodResult(MethodResultStatus.FailNotFound, "Could not find Region " & CStr(rowGroup.ElementAt(0)(DataFields.Region))))
                 _erroredRegions.Add(CStr(rowGroup.ElementAt(0)(DataFields.Region)))
                 Continue For
             End If
@@ -254,7 +260,7 @@ Public Class CustomerPricingImporter
             ' Customers are the ones listed for the region as of the current time.
             Dim customerList As List(Of BusinessObjects.Customer) = New BusinessObjects.Customer(_sysArgs, _dbTrans).ListAsCustomersByRegionId(CInt(regionItem.ID), Now)
             If customerList.Count = 0 Then
-                RaiseEvent ImportError(New MethodResult(MethodResultStatus.FailNotFound, "Could not find any Customers for Region " & rowGroup.ElementAt(0)(DataFields.Region)))
+                RaiseEvent ImportError(New MethodResult(MethodResultStatus.FailNotFound, "Could not find any Customers for Region " & CStr(rowGroup.ElementAt(0)(DataFields.Region))))
                 _erroredRegions.Add(CStr(rowGroup.ElementAt(0)(DataFields.Region)))
                 Continue For
             End If
@@ -264,8 +270,8 @@ Public Class CustomerPricingImporter
                 ' that product's failed lookup is reported.
                 If Not _erroredProductCodes.Contains(CStr(row(DataFields.ProductCode))) Then
                     Dim productFa As New Product.FilterArguments()
-                    productFa.ExternalProductCode.Eq(CStr(row(DataFields.ProductCode)))
-                    Dim productList As List(Of Product) = New Product(_sysArgs, _dbTrans).ListAsProductsWithProperties(productFa)
+                    productFa.ExternalProductCode("=") = CStr(row(DataFields.ProductCode))
+                    Dim productList As List(Of Product) = New Product(_sysArgs, _dbTrans).ListAsProductsWithProperties(productFa, Nothing)
                     ' Token 1 is the start date and token 4 is the end date. A row with fewer than
                     ' five tokens throws, which rolls back the whole import.
                     Dim deliveryPeriod = CStr(row(DataFields.DeliveryPeriod)).Split(" ")
@@ -279,7 +285,7 @@ Public Class CustomerPricingImporter
                     End Try
 
                     If productList.Count = 0 Then
-                        RaiseEvent ImportError(New MethodResult(MethodResultStatus.FailNotFound, "Could not find any Products for Product Code " & row(DataFields.ProductCode)))
+                        RaiseEvent ImportError(New MethodResult(MethodResultStatus.FailNotFound, "Could not find any Products for Product Code " & CStr(row(DataFields.ProductCode))))
                         _erroredProductCodes.Add(CStr(row(DataFields.ProductCode)))
                         Continue For
                     End If
@@ -291,14 +297,14 @@ Public Class CustomerPricingImporter
                             Do
                                 Dim productPricing As CustomerProductPricing = New CustomerProductPricing(_sysArgs, _dbTrans)
                                 Dim filterArguments As CustomerProductPricing.FilterArguments = New CustomerProductPricing.FilterArguments()
-                                filterArguments.CustomerId.Eq(customerItem.ID)
-                                filterArguments.ProductId.Eq(productItem.ID)
-                                filterArguments.CurrencyId.Eq(currencyId)
+                                filterArguments.CustomerId("=") = customerItem.ID
+                                filterArguments.ProductId("=") = productItem.ID
+                                filterArguments.CurrencyId("=") = currencyId
                                 ' The key is the midnight of a day. A day that falls outside the
                                 ' contract year set from the first row throws KeyNotFoundException
                                 ' and rolls back the import.
-                                filterArguments.CustomerPricingPeriodId.Eq(_customerPricingPeriods(startDateIter))
-                                filterArguments.DeletedDate.Gt(Now)
+                                filterArguments.CustomerPricingPeriodId("=") = _customerPricingPeriods(startDateIter)
+                                filterArguments.DeletedDate(">") = Now
                                 ' The result of the open is not checked before the fields below
                                 ' are set and saved.
                                 productPricing.OpenRecordByFilterArguments(filterArguments)

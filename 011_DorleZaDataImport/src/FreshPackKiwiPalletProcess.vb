@@ -353,7 +353,7 @@ Public Class FreshPackKiwiPalletProcess
                     ' packer.
                     .BatchId = GetBatchId(.PlantingId)
                     .FacilityId = _facilityId
-                    .PackrunCode = packrunName
+                    .DescriptionField = packrunName
                     .PackrunTypeId = 1
                     .PackrunStatusId = 1
                     .Active = False
@@ -383,7 +383,7 @@ Public Class FreshPackKiwiPalletProcess
                         Throw New ApplicationException($"Unable to create packrun record: {result.ErrorMessage}")
                     End If
 
-                    .PackrunCode = packrunName
+                    .DescriptionField = packrunName
                     .SaveRecord()
 
                     ' while we are creating packruns here, we also add in the QC lot for this packrun
@@ -570,7 +570,7 @@ Public Class FreshPackKiwiPalletProcess
     ''' </summary>
     Private Function GetPackrun(code As String) As Packrun
         ' Only packruns created or opened in CreatePackRuns are found here.
-        Dim packrun = _packruns.FirstOrDefault(Function(x) x.PackrunCode = code)
+        Dim packrun = _packruns.FirstOrDefault(Function(x) x.DescriptionField = code)
         If packrun Is Nothing Then
             Throw New ApplicationException(String.Format("Could not find packrun {0}", code))
         End If
@@ -588,7 +588,7 @@ Public Class FreshPackKiwiPalletProcess
         If supplier.OpenRecordBySupplierCode(growerCode).Result <> IMethodResult.MethodResultStatus.Success Then
             supplier.AddNew()
             supplier.SupplierCode = growerCode
-            supplier.SupplierDescription = growerCode
+            supplier.DescriptionField = growerCode
             supplier.EntityId = GetEntityId(growerCode)
             result = supplier.SaveRecord()
             If result.Result <> IMethodResult.MethodResultStatus.Success Then
@@ -658,7 +658,7 @@ Public Class FreshPackKiwiPalletProcess
             End If
 
             ' fill in the pallet number, facility id and save the record here
-            .PalletNumber = formattedPalletNumber
+            .LookupField = formattedPalletNumber
             ' FullPalletNumber is derived from the padded number, so PalletNumber must be set
             ' first.
             .FullPalletNumber = .CalculatePalletNumber(.PalletNumber, _dbTrans)
@@ -713,9 +713,9 @@ Public Class FreshPackKiwiPalletProcess
                     weight = product.Weight
                 End If
 
-                ' Packs are created as Graded, using the pack job and pack id mappings built
+                ' Packs are created as Packed, using the pack job and pack id mappings built
                 ' in CreatePackJobs.
-                result = pack.CreateInventoryImportPacks(packrun.PlantingId, packrun.BatchId, CInt(product.ID), packDate, _facilityId, packNumberList, weight, packrun.HarvestDate, _dbTrans, PackStatus.PackStatusIndex.Graded, _packJobMappings, _packNumberMappings, #12/31/2099#)
+                result = pack.CreateInventoryImportPacks(packrun.PlantingId, packrun.BatchId, CInt(product.ID), packDate, _facilityId, packNumberList, weight, packrun.HarvestDate, _dbTrans, PackStatus.PackStatusIndex.Packed, _packJobMappings, _packNumberMappings, #12/31/2099#)
 
                 If result.Result <> IMethodResult.MethodResultStatus.Success Then
                     Throw New Exception(String.Format("Error creating packs with product {0} for pallet {1}: {2}", materialGroup.Key, pallet.PalletNumber, result.ErrorMessage))

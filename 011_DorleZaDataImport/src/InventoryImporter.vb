@@ -43,15 +43,15 @@ Public Class InventoryImporter
     Public Function ImportFile(ByVal importFormat As InventoryImportFormat, ByVal filePath As String, ByVal locationRoomId As Integer) As IMethodResult
         _importFormat = importFormat
         Select Case importFormat.ID
-            Case InventoryImportFormat.InventoryImportFormatIndex.Burrotronics
+            Case InventoryImportFormat.InventoryImportFormatIndex.BurrotronicsImport
                 If DorleZa.BusinessObjects.Registry.AppReg(_sysArgs).UseBurrotronicsV2 Then
                     Return ImportXmlFile(importFormat, filePath)
                 Else
                     Return ImportXmlFileOriginal(importFormat, filePath)
                 End If
-            Case InventoryImportFormat.InventoryImportFormatIndex.Intritec
+            Case InventoryImportFormat.InventoryImportFormatIndex.IntritecImport
                 Return ImportCsvFile(importFormat, filePath)
-            Case InventoryImportFormat.InventoryImportFormatIndex.AvoPlus
+            Case InventoryImportFormat.InventoryImportFormatIndex.AvoPlusLoadout
                 Return ImportAvoPlusFile(importFormat, filePath, locationRoomId)
             Case Else
                 Return New MethodResult(MethodResultStatus.BusinessRuleViolation, "Import format not supported")
@@ -228,7 +228,7 @@ Public Class InventoryImporter
 
                                 ' A pack date equal to the DateTime default means none was given
                                 ' to the constructor, so the receipted date is used instead.
-                                readResult = curPack.CreateInventoryImportPacks(plantingid, bid, productId, If(_packDate = Nothing, _inwardsReceipt.ReceiptedDate, _packDate), _inwardsReceipt.SourceFacilityId, pallettoBoxesSerials.ToList, uomQuantity, _inwardsReceipt.ReceiptedDate, tran, PackStatus.PackStatusIndex.Ready, Nothing, Nothing, #12/31/2099#)
+                                readResult = curPack.CreateInventoryImportPacks(plantingid, bid, productId, If(_packDate = Nothing, _inwardsReceipt.ReceiptedDate, _packDate), _inwardsReceipt.SourceFacilityId, pallettoBoxesSerials.ToList, uomQuantity, _inwardsReceipt.ReceiptedDate, tran, PackStatus.PackStatusIndex.Instore, Nothing, Nothing, #12/31/2099#)
 
                                 If (readResult.Result <> MethodResultStatus.Successful) Then
                                     BuildError($"Error creating packs with product {inventoryImportProduct} for pallet {p.SSCCNo}: {readResult.ErrorMessage}", sbError)
@@ -419,7 +419,7 @@ Public Class InventoryImporter
                                     End If
                                 Next
 
-                                readResult = New Pack(_sysArgs, tran).CreateInventoryImportPacks(plantingId, batchId, productId, If(_packDate = Nothing, _inwardsReceipt.ReceiptedDate, _packDate), _inwardsReceipt.SourceFacilityId, InnerPackRecordIDList, qtyCapacity, _inwardsReceipt.ReceiptedDate, tran, PackStatus.PackStatusIndex.Ready, Nothing, Nothing, #12/31/2099#)
+                                readResult = New Pack(_sysArgs, tran).CreateInventoryImportPacks(plantingId, batchId, productId, If(_packDate = Nothing, _inwardsReceipt.ReceiptedDate, _packDate), _inwardsReceipt.SourceFacilityId, InnerPackRecordIDList, qtyCapacity, _inwardsReceipt.ReceiptedDate, tran, PackStatus.PackStatusIndex.Instore, Nothing, Nothing, #12/31/2099#)
 
                                 If (readResult.Result <> MethodResultStatus.Successful) Then
                                     Throw New Exception($"Error creating packs with product {inventoryImportVarietyitem} for pallet {curPalletNo}: {readResult.ErrorMessage}")
@@ -656,7 +656,7 @@ Public Class InventoryImporter
                             End If
                         Next
 
-                        readResult = New Pack(_sysArgs, tran).CreateInventoryImportPacks(packPlantingId, packBatchId, packProductId, packGroup(0).PackDate, _inwardsReceipt.SourceFacilityId, packNumbers, packWeight, _inwardsReceipt.ReceiptedDate, tran, PackStatus.PackStatusIndex.Ready, allPackJobs, Nothing, #12/31/2099#)
+                        readResult = New Pack(_sysArgs, tran).CreateInventoryImportPacks(packPlantingId, packBatchId, packProductId, packGroup(0).PackDate, _inwardsReceipt.SourceFacilityId, packNumbers, packWeight, _inwardsReceipt.ReceiptedDate, tran, PackStatus.PackStatusIndex.Instore, allPackJobs, Nothing, #12/31/2099#)
                         If readResult.Result <> MethodResultStatus.Successful Then
                             Throw New Exception($"Error creating packs with product {curProductCode} for pallet {curPalletNo}: {readResult.ErrorMessage}")
                         End If
@@ -864,7 +864,7 @@ Public Class InventoryImporter
                                 newpackcreationDate = _inwardsReceipt.ReceiptedDate
                         End Select
 
-                        readResult = newpack.CreateInventoryImportPacks(plantingid, curBatchId, productID, curPackDate, _inwardsReceipt.SourceFacilityId, noOfBoxes, uomQuantity, tran, packs, newpackcreationDate, PackStatus.PackStatusIndex.Ready, row.HarvestDate)
+                        readResult = newpack.CreateInventoryImportPacks(plantingid, curBatchId, productID, curPackDate, _inwardsReceipt.SourceFacilityId, noOfBoxes, uomQuantity, tran, packs, newpackcreationDate, PackStatus.PackStatusIndex.Instore, row.HarvestDate)
                         If readResult.Result <> MethodResultStatus.Successful Then
                             Throw New Exception($"Error creating packs with product {curProductCode} for pallet {curPalletNo}: {readResult.ErrorMessage}")
                         End If
@@ -993,9 +993,9 @@ Public Class InventoryImporter
     Private Function ValidatePalletNumber(palletNumber As String, importFormat As InventoryImportFormat.InventoryImportFormatIndex) As IMethodResult
         If Not IsNumeric(palletNumber) Then
             Return New MethodResult(MethodResultStatus.BusinessRuleViolation, $"Pallet number {palletNumber} contains non numeric characters")
-        ElseIf ((importFormat <> InventoryImportFormat.InventoryImportFormatIndex.AvoPlus) AndAlso (palletNumber.ToString.Length <> 9)) OrElse ((importFormat = InventoryImportFormat.InventoryImportFormatIndex.AvoPlus) AndAlso (palletNumber.ToString.Length <> 8)) Then
+        ElseIf ((importFormat <> InventoryImportFormat.InventoryImportFormatIndex.AvoPlusLoadout) AndAlso (palletNumber.ToString.Length <> 9)) OrElse ((importFormat = InventoryImportFormat.InventoryImportFormatIndex.AvoPlusLoadout) AndAlso (palletNumber.ToString.Length <> 8)) Then
             Return New MethodResult(MethodResultStatus.BusinessRuleViolation, $"Pallet number {palletNumber} is of incorrect length")
-        ElseIf (importFormat <> InventoryImportFormat.InventoryImportFormatIndex.AvoPlus) AndAlso (palletNumber.ToString.Substring(0, 2) <> _packingCode) Then
+        ElseIf (importFormat <> InventoryImportFormat.InventoryImportFormatIndex.AvoPlusLoadout) AndAlso (palletNumber.ToString.Substring(0, 2) <> _packingCode) Then
             Return New MethodResult(MethodResultStatus.BusinessRuleViolation, $"Pallet {palletNumber} is invalid for the source facility packer")
         End If
         Return New MethodResult(MethodResultStatus.Successful)
@@ -1157,7 +1157,7 @@ Public Class InventoryImporter
             varieties.Add(product.VarietyId, batchDetails)
         End If
 
-        If Not productMap.Keys.Contains(Of String)(productCode) Then
+        If Not productMap.Keys.Contains(productCode) Then
             productMap.Add(productCode, New List(Of ProductMapping))
         End If
         For Each item In productMap(productCode)

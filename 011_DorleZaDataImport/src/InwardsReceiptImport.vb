@@ -107,14 +107,14 @@ Public Class InwardsReceiptImport
                     .ImportFileName = FileName
                     .ReceiptedDate = Date.Now
 
-                    .InwardsReceiptTypeId = InwardsReceiptTypeSet.IDs.Pallet
+                    .InwardsReceiptTypeId = InwardsReceiptType.InwardsReceiptTypeIndex.Pallet
 
                     ' With receipt statuses on, imported receipts start as Temporary.
                     ' Otherwise they go straight to Stock.
                     If Registry.AppReg(SysArgs, Transaction).UseInwardsReceiptStatus Then
-                        .InwardsReceiptStatusId = InwardsReceiptStatusSet.IDs.Temporary
+                        .InwardsReceiptStatusId = InwardsReceiptStatus.InwardsReceiptStatusIndex.Temporary
                     Else
-                        .InwardsReceiptStatusId = InwardsReceiptStatusSet.IDs.Stock
+                        .InwardsReceiptStatusId = InwardsReceiptStatus.InwardsReceiptStatusIndex.Stock
                     End If
                     .SourceFacilityId = -1
 

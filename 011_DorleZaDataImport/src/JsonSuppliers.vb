@@ -100,7 +100,7 @@ Public Class BCSupplier
 
             End If
             businessSupplier.SupplierCode = bcSupplier.no
-            If String.IsNullOrWhiteSpace(bcSupplier.name) Then businessSupplier.SupplierDescription = bcSupplier.no Else businessSupplier.SupplierDescription = bcSupplier.name
+            If String.IsNullOrWhiteSpace(bcSupplier.name) Then businessSupplier.DescriptionField = bcSupplier.no Else businessSupplier.DescriptionField = bcSupplier.name
             ' A new supplier gets a new entity coded like the supplier. An existing supplier
             ' reopens the entity it is linked to.
             If businessSupplier.IsNew Then

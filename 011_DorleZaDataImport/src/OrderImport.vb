@@ -73,9 +73,9 @@ Public Class OrderImport
 						' other codes below are passed as they stand.
 						.CustomerId = New Customer(_sysArgs, tran).GetIdByCode(firstRow.NzStr(ImportFieldNames.Customer).Trim())
 						.OrderTypeId = Registry.AppReg(_sysArgs, tran).DefaultOrderTypeId
-						' A separate Order instance generates the number, so the order being
-						' filled in is not touched. A new number is generated for every group.
-						.OrderNumber = New BusinessObjects.Order(_sysArgs, tran).GenerateNewOrderCode()
+						' The placeholder takes the next registry number when the order is saved,
+						' so every group gets a new number.
+						.OrderNumber = BusinessObjects.Order.NEW_ORDER
 
 						.PoNumber = firstRow.NzStr(ImportFieldNames.PurchaseOrder)
 						.OrderStatusId = Registry.AppReg(_sysArgs, tran).DefaultOrderStatusId

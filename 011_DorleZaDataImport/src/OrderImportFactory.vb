@@ -11,7 +11,7 @@ Public Class OrderImportFactory
         Dim importerInstance As IOrderImport
 
         Select Case importFormat
-            Case BusinessObjects.OrderImportFormat.OrderImportFormatIndex.BrarovanImport
+            Case BusinessObjects.OrderImportFormat.OrderImportFormatIndex.Brarovan
                 importerInstance = New BrarovanOrderImport(sysArgs)
             Case Else
                 Throw New Exception("Order import format not implemented. Please contact support for assistance.")

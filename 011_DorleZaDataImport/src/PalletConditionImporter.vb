@@ -54,8 +54,8 @@ Public Class PalletConditionImporter
             If _palletIndicatorsDt Is Nothing Then
                 _palletIndicatorsDt = RadQueryBuilderUtils.BuildQuery(New PalletIndicator(_sysArgs, _tran)).
                     Select(Of PalletIndicator) _
-                    ({PalletIndicator.Cols.PalletIndicatorId,
-                     PalletIndicator.Cols.PalletIndicatorCode
+                    ({PalletIndicator.FieldNames.PalletIndicatorId,
+                     PalletIndicator.FieldNames.PalletIndicatorCode
                      }).
                      Execute(New PalletIndicator.FilterArguments() With {.PalletIndicatorTypeId = PalletIndicatorTypeId}, False, False)
             End If
@@ -170,7 +170,7 @@ Public Class PalletConditionImporter
 
     Private Function GetReceiptPalletData(inwardsReceiptId As UInt32) As DataTable
         Return RadQueryBuilderUtils.BuildQuery(New InwardsReceiptPallet(_sysArgs, _tran)).
-                    Select(Of Pallet)({Pallet.Cols.PalletId, Pallet.Cols.PalletNumber}).
+                    Select(Of Pallet)({Pallet.FieldNames.PalletId, Pallet.FieldNames.PalletNumber}).
                     InnerJoin(Of InwardsReceiptPallet)(New Pallet()).
                     Execute(New InwardsReceiptPallet.FilterArguments() _
                     With {.InwardsReceiptId = inwardsReceiptId}, False, False)

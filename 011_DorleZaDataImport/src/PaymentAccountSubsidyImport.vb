@@ -138,7 +138,7 @@ Public Class PaymentAccountSubsidyImport
 
         ret.SetSysArgs(SysArgs, Transaction)
 
-        ret.OpenRecordWithProperties(fargs).ThrowIfError($"{ret.ClassNameAsWords} Record does not exist ({fargs.FilterParameters.ConvertToReadableString})")
+        ret.OpenRecordWithProperties(fargs, Nothing).ThrowIfError($"{ret.ClassNameAsWords} Record does not exist ({fargs.FilterParameters.ConvertToReadableString})")
 
         Return CInt(ret.ID)
 

@@ -8,7 +8,7 @@ Public Class PickerImportFactory
     ''' </summary>
     Public Shared Function GetPickerImporter(sysArgs As ISystemArguments, exportFormat As PayrollExportFormat.PayrollExportFormatIndex) As IPickerImport
         Select Case exportFormat
-            Case PayrollExportFormat.PayrollExportFormatIndex.MontagePayrollExportFormat
+            Case PayrollExportFormat.PayrollExportFormatIndex.Montage
                 Return New MontagePickerImport(sysArgs)
             Case Else
                 Throw New NotImplementedException("Payroll Export Format Not Supported. Please contact Administrator.")

@@ -713,7 +713,7 @@ Public Class SupplierFileImporter
                 .EntityId = GetIdFromMappingObject(EntityStrings.EntityCode, row, EntityFields)
                 .DeletedDate = Torvovia.Interfaces.Constants.EmptyDateValue
                 .SupplierCode = row.NzStr(SupplierStrings.SupplierCode)
-                .SupplierDescription = row.NzStr(SupplierStrings.SupplierName)
+                .DescriptionField = row.NzStr(SupplierStrings.SupplierName)
                 .AccountingBranchId = GetIdFromMappingObject(SupplierStrings.SupplierClass, row, SupplierFields)
                 ' Each record is one file line, so '|' stands for a line break in the label
                 ' text. "12 Main Rd|Hastings" is saved as two lines.

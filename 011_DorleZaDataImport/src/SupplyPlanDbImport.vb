@@ -21,8 +21,8 @@ Public Class SupplyPlanDbImport
 	Public ReadOnly Property ConnectionString
 		Get
 			Dim raw = Registry.AppReg(_sysArgs).SupplyPlanImportConnectionString
-			' The stored connection string is TripleDES-encrypted and is decrypted on every read.
-			Return RadEncrypt.SimpleDecrypt(RadEncrypt.EncryptMethodIndex.TripleDes, raw)
+			' The stored connection string is encrypted and is decrypted on every read.
+			Return RadEncrypt.SimpleDecrypt(RadEncrypt.EncryptMethodIndex.ConnectionString, raw)
 		End Get
 	End Property
 
@@ -116,7 +116,7 @@ Public Class SupplyPlanDbImport
 							Select(Function(dr) ISODate.GetDateByIsoWeek(
 													RadExtensions.NzInt(dr, ViewFieldNames.Season),
 													RadExtensions.NzInt(dr, ViewFieldNames.ISOWeek),
-													DynamicDateIsoWeekParameter.DayOfWeek.Monday)).Min
+													DynamicDateIsoWeekParameter.DayOfWeek.First)).Min
 
 		'to dates
 		Dim endDate = dt.AsEnumerable().
@@ -124,7 +124,7 @@ Public Class SupplyPlanDbImport
 							Select(Function(dr) ISODate.GetDateByIsoWeek(
 													RadExtensions.NzInt(dr, ViewFieldNames.Season),
 													RadExtensions.NzInt(dr, ViewFieldNames.ISOWeek),
-													DynamicDateIsoWeekParameter.DayOfWeek.Sunday)).Max
+													DynamicDateIsoWeekParameter.DayOfWeek.Seventh)).Max
 
 		Return (startDate, endDate)
 	End Function

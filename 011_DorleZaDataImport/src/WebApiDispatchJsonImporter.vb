@@ -168,8 +168,8 @@ Public Class WebApiDispatchJsonImporter
             appReg.NextReceiptNumber = CInt(CDbl(receiptNumber) + 1)
             .InwardsReceiptNumber = receiptNumber
             .ExternalLoadRef = dispatchJson.DispatchNumber
-            .InwardsReceiptTypeId = CInt(BusinessObjects.InwardsReceipt.ReceiptType.IntakeType.Import)
-            .InwardsReceiptStatusId = CInt(BusinessObjects.InwardsReceipt.ReceiptStatus.StatusType.Open)
+            .InwardsReceiptTypeId = CInt(BusinessObjects.InwardsReceiptType.InwardsReceiptTypeIndex.Import)
+            .InwardsReceiptStatusId = CInt(BusinessObjects.InwardsReceiptStatus.InwardsReceiptStatusIndex.Open)
             .SourceFacilityId = -1
             .TransportCompanyId = -1
 

@@ -47,7 +47,7 @@ Public Class WebApiExporterImport
                 marketer.AddNew()
             End If
             marketer.MarketerCode = jsonExporter.Code
-            marketer.MarketerDescription = jsonExporter.Description
+            marketer.DescriptionField = jsonExporter.Description
             marketer.DeletedDate = jsonExporter.DeletedDate
             marketer.IsParentMarketer = CBool(jsonExporter.IsParentExporter)
             marketer.MarketerAddress = jsonExporter.PhysicalAddress

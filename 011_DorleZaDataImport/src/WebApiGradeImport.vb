@@ -68,7 +68,7 @@ Public Class WebApiGradeImport
             End If
 
             grade.GradeCode = gradeJson.Code
-            grade.GradeDescription = gradeJson.Description
+            grade.DescriptionField = gradeJson.Description
             grade.DeletedDate = gradeJson.DeletedDate
             ' Set on every record, whether it was newly added or reopened.
             grade.ValidateTag = False

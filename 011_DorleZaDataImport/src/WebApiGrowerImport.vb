@@ -69,7 +69,7 @@ Public Class WebApiGrowerImport
         supplierId = WebApiImportHelper.GetBusinessObjectId(masterData.Suppliers, grower.SupplierCode, -1)
 
         supplierGrower.SupplierCode = grower.Code
-        supplierGrower.SupplierDescription = grower.Description
+        supplierGrower.DescriptionField = grower.Description
         supplierGrower.EntityId = supplierId
         supplierGrower.DeletedDate = grower.DeletedDate
         supplierGrower.Longitude = grower.Longitude

@@ -60,7 +60,7 @@ Public Class WebApiGrowingMethodImport
                 growingMethod.AddNew()
             End If
 
-            growingMethod.Code = methodJson.Code
+            growingMethod.DescriptionField = methodJson.Code
             growingMethod.Description = methodJson.Description
             ' Copied every time, so the local deleted state follows GardeLin.
             growingMethod.DeletedDate = methodJson.DeletedDate

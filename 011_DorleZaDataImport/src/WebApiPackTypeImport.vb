@@ -38,7 +38,7 @@ Public Class WebApiPackTypeImport
             handlingUnit.PackagingMaterialId = Me.CreatePackagingMaterial(sysArgs, packType, handlingUnit.PackagingMaterialId, trans)
 
             handlingUnit.HandlingUnitCode = packType.Code
-            handlingUnit.HandlingUnitDescription = packType.Description
+            handlingUnit.DescriptionField = packType.Description
             handlingUnit.DeletedDate = packType.DeletedDate
             handlingUnit.ChargeRate = packType.PaymentRate
             result = handlingUnit.SaveRecord()
@@ -53,7 +53,7 @@ Public Class WebApiPackTypeImport
             result = packTypeBO.OpenRecordByPackTypeCode(packType.Code)
             If result.Result <> IMethodResult.MethodResultStatus.Success Then packTypeBO.AddNew()
             packTypeBO.PackTypeCode = packType.Code
-            packTypeBO.PackTypeDescription = packType.Description
+            packTypeBO.DescriptionField = packType.Description
             packTypeBO.DeletedDate = packType.DeletedDate
             result = packTypeBO.SaveRecord()
             RaiseEvent RecordSaved(result, packTypeBO.ClassNameAsWords, packType.Code)

@@ -44,7 +44,7 @@ Public Class WebApiProduceImport : Implements IGardeLinWebApiMasterDataImporter
                     rec.AddNew()
                 End If
                 rec.ProduceCode = MarketerProduce.Code
-                rec.ProduceDescription = MarketerProduce.Description
+                rec.DescriptionField = MarketerProduce.Description
                 ' Always copied, so the stored deleted date tracks the marketer's value.
                 rec.DeletedDate = MarketerProduce.DeletedDate
                 result = rec.SaveRecord

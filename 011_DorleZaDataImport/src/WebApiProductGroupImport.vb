@@ -29,7 +29,7 @@ Public Class WebApiProductGroupImport
                    End If
 
                    productGroup.ProductGroupCode = productGroupJson.Code
-                   productGroup.ProductGroupDescription = productGroupJson.Description
+                   productGroup.DescriptionField = productGroupJson.Description
                    productGroup.DeletedDate = productGroupJson.DeletedDate
 
                    result = productGroup.SaveRecord()

@@ -31,7 +31,7 @@ Public Class WebApiProductSizeImport
         If res.Result <> IMethodResult.MethodResultStatus.Successful Then feed.AddNew()
 
         feed.ProductSizeCode = jsonObje.Code
-        feed.ProductSizeDescription = jsonObje.Description
+        feed.DescriptionField = jsonObje.Description
         feed.DeletedDate = jsonObje.DeletedDate
         feed.ProduceId = CInt(produce.Id)
 

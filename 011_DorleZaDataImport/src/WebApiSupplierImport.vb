@@ -86,7 +86,7 @@ Public Class WebApiSupplierImport
                 supplier.AddNew()
             End If
             supplier.SupplierCode = gardeLinSupplier.Code
-            supplier.SupplierDescription = gardeLinSupplier.Description
+            supplier.DescriptionField = gardeLinSupplier.Description
             ' This links the supplier to the entity saved above.
             supplier.EntityId = CInt(gardeLinSupplier.Id)
             result = supplier.SaveRecord()

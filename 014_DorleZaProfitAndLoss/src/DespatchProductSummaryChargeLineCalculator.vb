@@ -141,7 +141,7 @@ Public Class DespatchProductSummaryChargeLineCalculator
         Try
             'fetch purchase orders from db
             Dim purchaseOrderFilterArgs As New PurchaseOrder.FilterArguments
-            purchaseOrderFilterArgs.AddParameter(PurchaseOrder.TableAndFieldNames.purchaseOrderId, purchaseOrderIds)
+            purchaseOrderFilterArgs.AddParameter(PurchaseOrder.FieldNames.purchaseOrderId, purchaseOrderIds)
 
             Dim bo As New PurchaseOrder(_sysArgs, _dbTrans)
             Dim dt As DataTable = bo.FetchListWithProperties(purchaseOrderFilterArgs, New List(Of String) From {"InwardsReceiptId"})
@@ -190,12 +190,12 @@ Public Class DespatchProductSummaryChargeLineCalculator
     Private Function CreateChargeRecords(ByVal inwardsReceiptIds As List(Of Integer)) As IMethodResult
         Try
             Dim filters As New DespatchProductSummary.FilterArguments
-            filters.AddParameter(DespatchProductSummary.TableAndFieldNames.inwardsReceiptId, inwardsReceiptIds)
+            filters.AddParameter(DespatchProductSummary.FieldNames.inwardsReceiptId, inwardsReceiptIds)
 
             Dim dataTable As DataTable
             Try
                 'order is crucial in ensuring that the totals are calculated on the old cost, therefore sort is not possible
-                dataTable = New DespatchProductSummary(_sysArgs, _dbTrans).FetchListWithProperties(filters, New List(Of String) From {DespatchProductSummary.TableAndFieldNames.despatchProductSummaryId, DespatchProductSummary.TableAndFieldNames.inwardsReceiptId, DespatchProductSummary.TableAndFieldNames.inwardsReceiptProductId, DespatchProductSummary.TableAndFieldNames.despatchID, DespatchProductSummary.TableAndFieldNames.inwardsReceiptRatio})
+                dataTable = New DespatchProductSummary(_sysArgs, _dbTrans).FetchListWithProperties(filters, New List(Of String) From {DespatchProductSummary.FieldNames.despatchProductSummaryId, DespatchProductSummary.FieldNames.inwardsReceiptId, DespatchProductSummary.FieldNames.inwardsReceiptProductId, DespatchProductSummary.FieldNames.despatchID, DespatchProductSummary.FieldNames.inwardsReceiptRatio})
             Catch ex As Exception
                 Throw New Exception($"Error fetching despatch product summary records for charge line creation: {ex.Message}")
             End Try
@@ -203,8 +203,8 @@ Public Class DespatchProductSummaryChargeLineCalculator
             Dim result As New MethodResult(IMethodResult.MethodResultStatus.Success)
 
             'initialise lookup data
-            Dim inwardsReceiptProductIds As List(Of Integer) = dataTable.AsEnumerable.Select(Function(x) x.NzInt(DespatchProductSummary.TableAndFieldNames.inwardsReceiptProductId)).Distinct.ToList
-            Dim deliveryHeaderIds As List(Of Integer) = dataTable.AsEnumerable.Select(Function(x) x.NzInt(DespatchProductSummary.TableAndFieldNames.despatchID)).Distinct.ToList
+            Dim inwardsReceiptProductIds As List(Of Integer) = dataTable.AsEnumerable.Select(Function(x) x.NzInt(DespatchProductSummary.FieldNames.inwardsReceiptProductId)).Distinct.ToList
+            Dim deliveryHeaderIds As List(Of Integer) = dataTable.AsEnumerable.Select(Function(x) x.NzInt(DespatchProductSummary.FieldNames.despatchID)).Distinct.ToList
             ' Lookups for every receipt, product and despatch are loaded once here, so the
             ' per-row calls below read from them.
             _helper.InitLookupData(inwardsReceiptIds, inwardsReceiptProductIds, deliveryHeaderIds)
@@ -212,31 +212,31 @@ Public Class DespatchProductSummaryChargeLineCalculator
 
             For i As Integer = 0 To dataTable.Rows.Count - 1
                 Dim dr As DataRow = dataTable.Rows(i)
-                Dim despatchProductSummaryId As Integer = dr.NzInt(DespatchProductSummary.TableAndFieldNames.despatchProductSummaryId)
-                Dim inwardsReceiptId As Integer = dr.NzInt(DespatchProductSummary.TableAndFieldNames.inwardsReceiptId)
-                Dim inwardsReceiptProductId As Integer = dr.NzInt(DespatchProductSummary.TableAndFieldNames.inwardsReceiptProductId)
-                Dim inwardsReceiptRatio As Decimal = dr.NzDec(DespatchProductSummary.TableAndFieldNames.inwardsReceiptRatio)
+                Dim despatchProductSummaryId As Integer = dr.NzInt(DespatchProductSummary.FieldNames.despatchProductSummaryId)
+                Dim inwardsReceiptId As Integer = dr.NzInt(DespatchProductSummary.FieldNames.inwardsReceiptId)
+                Dim inwardsReceiptProductId As Integer = dr.NzInt(DespatchProductSummary.FieldNames.inwardsReceiptProductId)
+                Dim inwardsReceiptRatio As Decimal = dr.NzDec(DespatchProductSummary.FieldNames.inwardsReceiptRatio)
 
                 'inwards receipt
                 Dim inwardsCost As Decimal = _helper.GetTotalPurchaseCost(inwardsReceiptId, inwardsReceiptProductId)
                 ' TotalCost and OriginalCost start equal. Only DistributeExcludedProductCosts
                 ' later makes them differ.
-                AddChargeLine(despatchProductSummaryId, DespatchProductSummaryChargeType.DespatchProductSummaryChargeTypeIndex.InwardsReceipt, inwardsCost * inwardsReceiptRatio, inwardsCost * inwardsReceiptRatio)
+                AddChargeLine(despatchProductSummaryId, DespatchProductSummaryChargeType.DespatchProductSummaryChargeTypeIndex.PurchasePrice, inwardsCost * inwardsReceiptRatio, inwardsCost * inwardsReceiptRatio)
 
                 'handling unit charge lines
                 Dim handlingCost As Decimal = _helper.GetTotalHandlingUnitCost(inwardsReceiptId, inwardsReceiptProductId)
-                AddChargeLine(despatchProductSummaryId, DespatchProductSummaryChargeType.DespatchProductSummaryChargeTypeIndex.HandlingUnits, handlingCost * inwardsReceiptRatio, handlingCost * inwardsReceiptRatio)
+                AddChargeLine(despatchProductSummaryId, DespatchProductSummaryChargeType.DespatchProductSummaryChargeTypeIndex.HandlingUnitCharge, handlingCost * inwardsReceiptRatio, handlingCost * inwardsReceiptRatio)
 
                 'pallet charge lines
                 Dim PalletCost As Decimal = _helper.GetTotalPalletCost(inwardsReceiptId, inwardsReceiptProductId)
-                AddChargeLine(despatchProductSummaryId, DespatchProductSummaryChargeType.DespatchProductSummaryChargeTypeIndex.Pallets, PalletCost * inwardsReceiptRatio, PalletCost * inwardsReceiptRatio)
+                AddChargeLine(despatchProductSummaryId, DespatchProductSummaryChargeType.DespatchProductSummaryChargeTypeIndex.PalletCharge, PalletCost * inwardsReceiptRatio, PalletCost * inwardsReceiptRatio)
 
 
                 'sundry costs
                 For Each kvp In _helper.GetSundryCosts(inwardsReceiptId, inwardsReceiptProductId)
                     ' Item1 of the key becomes the SundryCostTypeId. The other charge types
                     ' keep the default of -1.
-                    AddChargeLine(despatchProductSummaryId, DespatchProductSummaryChargeType.DespatchProductSummaryChargeTypeIndex.SundryCost, kvp.Value * inwardsReceiptRatio, kvp.Value * inwardsReceiptRatio, kvp.Key.Item1)
+                    AddChargeLine(despatchProductSummaryId, DespatchProductSummaryChargeType.DespatchProductSummaryChargeTypeIndex.PurchaseOrderOperationalCost, kvp.Value * inwardsReceiptRatio, kvp.Value * inwardsReceiptRatio, kvp.Key.Item1)
                 Next
                 ' Percent done. For example, row 3 of 12 gives 3 / 12 * 100 = 25. For an empty
                 ' table the loop does not run, so no division happens.

@@ -50,7 +50,7 @@ Public Class ProfitAndLossProcessQueueHelper
                     cancellationToken.GetValueOrDefault.ThrowIfCancellationRequested()
                 End If
                 'All or nothing - wrap in transaction
-                result = Util.WrapActionInTransaction(Me._sysArgs, Function(ByVal tx As DbTransaction) CalculateCosts(tx) _
+                result = Torvovia.Core.Util.WrapActionInTransaction(Me._sysArgs, Function(ByVal tx As DbTransaction) CalculateCosts(tx) _
                                                       , False)
                 result.ThrowIfError()
                 RaiseEvent LogMessage(0, "Stored costs calculated.")
@@ -61,7 +61,7 @@ Public Class ProfitAndLossProcessQueueHelper
             If Registry.AppReg(Me._sysArgs).UsePaymentAccounts Then
                 RaiseEvent LogMessage(100, "Calculating subsidies.")
                 'This runs on its own
-                result = Util.WrapActionInTransaction(Me._sysArgs, Function(ByVal tx As DbTransaction) New Payments.Subsidies.SubsidyCalculator(Me._sysArgs, tx).CalculateSubsidies(), False)
+                result = Torvovia.Core.Util.WrapActionInTransaction(Me._sysArgs, Function(ByVal tx As DbTransaction) New Payments.Subsidies.SubsidyCalculator(Me._sysArgs, tx).CalculateSubsidies(), False)
                 ' A subsidy failure is only logged and does not stop the rest of the
                 ' recalculation.
                 If Not result.IsSuccessful Then
@@ -92,7 +92,7 @@ Public Class ProfitAndLossProcessQueueHelper
                 ' Each batch of up to 100 despatches commits in its own transaction, so a
                 ' cancellation or error leaves earlier batches in place.
                 For Each despatchIds As IEnumerable(Of Int32) In despatchIdsToProcess.InBatches(100)
-                    result = Util.WrapActionInTransaction(Me._sysArgs, Function(ByVal tx As DbTransaction) ProcessBatchUsingTransaction(tx, despatchIds.ToList), False)
+                    result = Torvovia.Core.Util.WrapActionInTransaction(Me._sysArgs, Function(ByVal tx As DbTransaction) ProcessBatchUsingTransaction(tx, despatchIds.ToList), False)
                     totalProcessed.AddRange(despatchIds.ToList)
                     ' Counts each batch once it has run. For example, with 250 despatches the
                     ' first batch reports 100/250 * 100 = 40 percent.
@@ -114,7 +114,7 @@ Public Class ProfitAndLossProcessQueueHelper
                     cancellationToken.GetValueOrDefault.ThrowIfCancellationRequested()
                 End If
                 RaiseEvent LogMessage(100, "Calculating payment account costs.")
-                result = Costs.PaymentAccountCostCalculator.RecalculatePaymentAccountCosts(Me._sysArgs, Nothing, Nothing)
+                result = Costs.PaymentAccountCostCalculator.RecalculatePaymentAccountCosts(Me._sysArgs, Nothing, CType(Nothing, System.ComponentModel.BackgroundWorker))
                 result.ThrowIfError()
                 RaiseEvent LogMessage(100, "Calculated payment account costs.")
             End If
@@ -162,7 +162,7 @@ Public Class ProfitAndLossProcessQueueHelper
         storedCostsCalculator.ReportProgress = LogMessageAction 'Raise event
         Dim filterArguments As New StoredCosts.StoredCostCalculationFilterArguments
         If Me.CalculateSeasonId > 0 Then
-            filterArguments.SeasonId("=") = Me.CalculateSeasonId
+            filterArguments.set_SeasonId("=", Me.CalculateSeasonId)
         End If
         Return storedCostsCalculator.RecalculatePalletLineStoredCosts(filterArguments)
     End Function
@@ -215,8 +215,8 @@ Public Class ProfitAndLossProcessQueueHelper
                 AND     (ProcessQueue.ProcessTypeId = {1}) 
                 AND     (ProcessQueue.ProcessStatusId = {2})
                 {3}
-            ", CInt(ProcessQueue.ProcessParentTypeId.palletline),
-            CInt(ProcessQueue.ProcessTypeId.storedcost),
+            ", CInt(ProcessParentType.ProcessParentTypeIndex.PalletLine),
+            CInt(ProcessType.ProcessTypeIndex.RecalculateStoredCosts),
             CInt(ProcessStatus.ProcessStatusIndex.waiting),
             If(Me.CalculateSeasonId > 0, String.Format(" AND Planting.SeasonId = {0}", Me.CalculateSeasonId), String.Empty))
             Using cmd As DbCommand = Data.CreateCommand(Me._sysArgs.Db, Nothing, sql)

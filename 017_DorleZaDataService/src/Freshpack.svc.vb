@@ -70,7 +70,7 @@ Partial Public Class PrintingService
                     Not suppressRepalletisationWarning AndAlso
                     m_PackObj.PalletId > 0 Then
 
-                    errMsg = $"Pack is on pallet {m_PackObj.Pallet.PalletNumber}."
+                    errMsg = $"Pack is on pallet {m_PackObj.Pallet.LookupField}."
                     ' Nothing has been moved at this point. The flag lets the caller tell this
                     ' refusal apart from an error and resend with
                     ' suppressRepalletisationWarning set.

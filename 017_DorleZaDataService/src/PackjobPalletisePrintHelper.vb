@@ -93,7 +93,7 @@ Public Class PackjobPalletisePrintHelper
         ' Modes other than Manual and SemiAuto fall through with partPallet False, so they always
         ' get a new pallet and card.
         Select Case packJob.PalletiseModeId
-            Case PalletiseMode.Manual
+            Case PalletiseMode.PalletiseModeIndex.Manual
                 'If this packjob is set up for manual palletise then check that the pallet that is selected in the edit page is a part pallet
                 'e.g. they must be using it to fill pallets
                 If packJob.PalletId <= 0 Then
@@ -102,11 +102,11 @@ Public Class PackjobPalletisePrintHelper
                 'The selected pallet may not be a part pallet, return an error so the client can deal with it
                 If Not packJob.Pallet.PartPallet Then
                     Return New MethodResult(MethodResultStatus.ApplicationError,
-                                            String.Format("Pallet {0} is full. Please change the pallet on the packjob to continue", packJob.Pallet.PalletNumber))
+                                            String.Format("Pallet {0} is full. Please change the pallet on the packjob to continue", packJob.Pallet.LookupField))
                 End If
                 partPallet = True
                 workingPalletId = packJob.PalletId
-            Case PalletiseMode.SemiAuto
+            Case PalletiseMode.PalletiseModeIndex.ManualAuto
                 'If this packjob is set up for semiauto palletise then check that the pallet assigned to the packjob is a part pallet
                 'e.g. they must be using it to fill pallets
                 If packJob.PalletId <= 0 Then
@@ -139,11 +139,11 @@ Public Class PackjobPalletisePrintHelper
                 Return New MethodResult(MethodResultStatus.ApplicationError, errorMessage)
             End If
 
-            ' Without pallet cards, the default base label format and the standard card type are
+            ' Without pallet cards, the default base label format and the full pallet card type are
             ' used.
             Dim labelFormat As Integer = If(packJob.PrintPalletCards, packJob.PalletCardFormatId,
                                             Registry.AppReg(sysArgs).DefaultBaseLabelFormatId)
-            Dim palletCardType As Integer = If(packJob.PrintPalletCards, packJob.PalletCardFormat.PalletCardTypeId, LabelGenerator.PalletCardType.Standard)
+            Dim palletCardType As Integer = If(packJob.PrintPalletCards, packJob.PalletCardFormat.PalletCardTypeId, LabelGenerator.PalletCardType.Full)
 
             'Print a new pallet card each time
             Dim printer As Printer = Nothing
@@ -158,11 +158,9 @@ Public Class PackjobPalletisePrintHelper
 
             End If
             result = New DorleZa.Reporting.LabelGenerator(sysArgs, Nothing).PrintPalletCards(New Integer() {workingPalletId},
-                                                                                                           CType(palletCardType, LabelGenerator.PalletCardType),
-                                                                                                           use_mobile_printing_station_area:=False, printing_station_area_id:=0, specific_printer:=printer,
-                                                                                                           labelformat:=labelFormat, user_id:=deviceUserId,
-                                                                                                           packjob_id:=CInt(packJob.ID),
-                                                                                                           stackno:=0, print_from:=0, print_to:=0, weight:=weight, packQuantity:=packQuantity)
+                                                                                                           CType(palletCardType, LabelGenerator.PalletCardType), False,
+                                                                                                           printer:=printer, palletCardFormatId:=labelFormat, userId:=deviceUserId,
+                                                                                                           packjobId:=CInt(packJob.ID), weight:=weight, palletisationQtyToPrint:=packQuantity)
 
             If result.Result <> MethodResultStatus.Success Then
                 sysArgs.LogError(result.ErrorMessage)

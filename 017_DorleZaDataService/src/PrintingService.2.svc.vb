@@ -440,13 +440,13 @@ Partial Public Class PrintingService
 
             ' Check pallet validity for the despatch
             If palletBus.PalletStatusId = PalletStatus.PalletStatusIndex.Despatched Then
-                Throw New Exception(String.Format("Unable to despatch pallet {0}: pallet is already despatched.", palletBus.PalletNumber))
+                Throw New Exception(String.Format("Unable to despatch pallet {0}: pallet is already despatched.", palletBus.LookupField))
             End If
             ' The status and facility checks come before the allocator is initialised, so a pallet
             ' that is already despatched or at another facility is rejected before any allocation
             ' work.
             If palletBus.FacilityId <> despBus.SourceFacilityId Then
-                Throw New Exception(String.Format("Unable to despatch pallet {0}: pallet is not at the source facility of the despatch.", palletBus.PalletNumber))
+                Throw New Exception(String.Format("Unable to despatch pallet {0}: pallet is not at the source facility of the despatch.", palletBus.LookupField))
             End If
 
             ' Initialise for the Order

@@ -63,7 +63,7 @@ Partial Public Class PrintingService
             Dim filterArgs As New BusinessObjects.vw_PalletPackSummary.FilterArguments
             filterArgs.PalletNumber("=") = palletNumber
             filterArgs.PackStatusId("=") = 2
-            Return New BusinessObjects.vw_PalletPackSummary(MainSysArgs).ListAsDataTable(filterArgs)
+            Return New BusinessObjects.vw_PalletPackSummary(MainSysArgs, Nothing).ListAsDataTable(filterArgs)
         End With
     End Function
 
@@ -82,7 +82,7 @@ Partial Public Class PrintingService
                 End If
                 'call print pallet card here
                 PrintPalletCard(errMsg, palletId, 1, palletCardFormatId, deviceUserId)
-                retVal = .PalletNumber
+                retVal = .LookupField
             Else
                 Throw New ApplicationException("Unable to create new pallet: " & errMsg)
             End If
@@ -194,7 +194,7 @@ Partial Public Class PrintingService
             ' Packs are added one at a time with no transaction passed. An exception stops the
             ' loop at that pack, and earlier additions are not rolled back here.
             For Each p As BusinessObjects.Pack In .Packs
-                AddPackToReworkRun(p.PackNumber, reworkRunId)
+                AddPackToReworkRun(p.LookupField, reworkRunId)
             Next
         End With
         Return True
@@ -203,7 +203,7 @@ Partial Public Class PrintingService
     Public Function GetReworkRunInfo(reworkRunId As Integer, bytes As Byte()) As Byte() Implements IPrintingService.GetReworkRunInfo
         Dim filterArgs As New BusinessObjects.vw_ReworkRunInfoComplete.FilterArguments
         filterArgs.ReworkRunId("=") = reworkRunId
-        Dim dt As DataTable = New BusinessObjects.vw_ReworkRunInfoComplete(MainSysArgs).ListAsDataTable(filterArgs)
+        Dim dt As DataTable = New BusinessObjects.vw_ReworkRunInfoComplete(MainSysArgs, Nothing).ListAsDataTable(filterArgs)
         'compare with passed in bytes - compress and return if different
         If bytes.Length = 0 OrElse Not BusinessObjects.Util.DataTablesEqual(dt, BusinessObjects.Util.GetDataTableFromCompressedBytes(bytes)) Then
             Return BusinessObjects.Util.GetCompressedDataTableBytes(dt)
@@ -392,7 +392,7 @@ Partial Public Class PrintingService
                 dt.Rows.Add(dr)
                 additionalPalletData.Merge(dt)
             End If
-            Return pallet.PalletNumber
+            Return pallet.LookupField
         Else
             Throw New ApplicationException("Unable to create new pallet: " & errMsg)
         End If

@@ -29,18 +29,18 @@ Partial Public Class PrintingService
         For Each id In palletCardTypeIds
             Dim dr As DataRow = defaultPalletCardFormatIds.NewRow()
             Select Case CType(id, PalletCardType.PalletCardTypeIndex)
-                Case PalletCardType.PalletCardTypeIndex.Temp
+                Case PalletCardType.PalletCardTypeIndex.TempPalletCard
                     ' TypeId is written as a literal in each case, not taken from id, so these
                     ' numbers must be kept matching the cases they sit in.
                     dr("TypeId") = 1
                     dr("FormatId") = ar.DefaultTempPalletCardFormat
-                Case PalletCardType.PalletCardTypeIndex.FullPallet
+                Case PalletCardType.PalletCardTypeIndex.FullPalletCard
                     dr("TypeId") = 2
                     dr("FormatId") = ar.DefaultFullPalletCardFormat
-                Case PalletCardType.PalletCardTypeIndex.Inwards
+                Case PalletCardType.PalletCardTypeIndex.InwardsPalletCard
                     dr("TypeId") = 4
                     dr("FormatId") = ar.DefaultInwardsPalletCardFormat
-                Case PalletCardType.PalletCardTypeIndex.SSCC
+                Case PalletCardType.PalletCardTypeIndex.SsccPalletCard
                     dr("TypeId") = 3
                     dr("FormatId") = ar.DefaultSSCCPalletCardFormat
                 Case PalletCardType.PalletCardTypeIndex.BinCard
@@ -408,7 +408,7 @@ WHERE Pack.PackNumber = @PackNumber"
         Dim args As New PalletCardFormat.FilterArguments
         args.DeletedDate(">=") = Now
         args.Id("<>") = -1
-        args.PalletCardTypeId("=") = PalletCardType.PalletCardTypeIndex.InwardsTablet
+        args.PalletCardTypeId("=") = PalletCardType.PalletCardTypeIndex.InwardsTabletPalletCard
         dt = New PalletCardFormat(MainSysArgs).FetchDataTableForTablet(args)
         dt.TableName = "PalletCardFormat"
         Return dt

@@ -149,8 +149,8 @@ Partial Public Class PrintingService
             dt = Pallet.GetPalletDetailDt(MainSysArgs, pallet).Copy
             dt.TableName = "PalletDetail"
 
-            ' The last argument is True only when the pallet status is RECEIPTED.
-            dtSummary = New vw_PalletPacks(MainSysArgs).GetPalletLinesDataSource(palletPackFilterArgs, pallet.PalletStatusId = PalletStatusName.RECEIPTED).Copy
+            ' The last argument is True only when the pallet status is Received.
+            dtSummary = New vw_PalletPacks(MainSysArgs, Nothing).GetPalletLinesDataSource(palletPackFilterArgs, pallet.PalletStatusId = PalletStatus.PalletStatusIndex.Received).Copy
             dtSummary.TableName = "PalletSummary"
 
             dtPackLines = pallet.GetPalletPacks(pallet.Id, False).Copy
@@ -262,8 +262,8 @@ Partial Public Class PrintingService
         If method.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
             inwardsProduct = pack.InwardsProduct
             supplierEnabled = pack.SupplierAllowsPackQuality
-            ' True only for PackStatusId.INSTORE.
-            instore = (pack.PackStatusId = PackStatusId.INSTORE)
+            ' True only for PackStatusIndex.Instore.
+            instore = (pack.PackStatusId = PackStatus.PackStatusIndex.Instore)
         Else
             ' Nothing converts to False for a Boolean, so all three ByRef flags read False
             ' before the exception.
@@ -431,7 +431,7 @@ Partial Public Class PrintingService
                     ' the pack labels, so the ElseIf branch only handles pack labels on their
                     ' own.
                     helper.SetupPrinting(args)
-                    Dim generator As New LabelGenerator(MainSysArgs)
+                    Dim generator As New LabelGenerator(MainSysArgs, Nothing)
                     generator.PrintPalletsWithPacks(args.PalletIds,
                                                     args.PalletPacksMap,
                                                     args.Printer.Printer,
@@ -541,7 +541,7 @@ Partial Public Class PrintingService
                         End If
 
                     End If
-                    palletNumberCollection.Add(pallet.PalletNumber)
+                    palletNumberCollection.Add(pallet.LookupField)
                     If Not .ReceiptPalletToFacility(palletNumberCollection, .DestinationFacilityId, CType(receipt.ID, Integer), errMsg, False, trans, True, deviceName) Then
                         Throw New ApplicationException(errMsg)
                     End If

@@ -63,7 +63,7 @@ Partial Public Class PrintingService
         Dim p As New Pack
         p.OpenRecord(packId)
 
-        If p.PackJob.Packrun.PackrunStatusId = PackrunStatus.Completed Then
+        If p.PackJob.Packrun.PackrunStatusId = PackrunStatus.PackrunStatusIndex.Completed Then
             Return True
         Else
             Return False
@@ -226,7 +226,7 @@ Partial Public Class PrintingService
     End Function
 
     Public Function GetFieldPackQuality(ByRef defaultFieldPackQualityId As Integer) As DataTable Implements IPrintingService.GetFieldPackQuality
-        Dim r As Registry = Registry.AppReg(Me.MainSysArgs)
+        Dim r = Registry.AppReg(Me.MainSysArgs)
         defaultFieldPackQualityId = r.DefaultFieldPackQualityId
         Dim fa As New FieldPackQuality.FilterArguments
         ' Keeps rows whose deleted date is now or later. Pick rates, pickers and pallet types
@@ -455,7 +455,7 @@ Partial Public Class PrintingService
 
             ' Weighing is allowed only for instore pallets of inwards product. The first
             ' failed rule is returned as the message.
-            If p.PalletStatusId <> PalletStatus.Instore Then
+            If p.PalletStatusId <> PalletStatus.PalletStatusIndex.Instore Then
                 Throw New Exception("Only instore pallets can be weighed.")
             End If
 

@@ -100,7 +100,7 @@ Partial Public Class PrintingService
             End If
 
             If pallet.IsOnHold() Then
-                Throw New ApplicationException(String.Format("Pallet {0} is on hold, pallet indicator type must be removed to continue.", pallet.PalletNumber))
+                Throw New ApplicationException(String.Format("Pallet {0} is on hold, pallet indicator type must be removed to continue.", pallet.LookupField))
             End If
 
             Dim packProductIds = pallet.ListPackProductIds
@@ -110,8 +110,8 @@ Partial Public Class PrintingService
                 Dim p2pt As ProductToPalletType = New ProductToPalletType(MainSysArgs, trns)
 
                 p2ptFilterArgs = New ProductToPalletType.FilterArguments
-                p2ptFilterArgs.PalletTypeId(FilterArguments.Compare.Equals) = palletTypeId
-                p2ptFilterArgs.AddParameter(p2pt.TableName, "ProductId", DbType.Int32, packProductIds, FilterArguments.Criteria.Equals)
+                p2ptFilterArgs.PalletTypeId("=") = palletTypeId
+                p2ptFilterArgs.AddParameter(p2pt.TableName, "ProductId", DbType.Int32, packProductIds, "IN")
 
                 ' Every listed product needs a mapping to the target pallet type. For example,
                 ' two product ids with only one mapping give 1 <> 2, and the rework is
@@ -125,7 +125,7 @@ Partial Public Class PrintingService
             palletsToreceipt.Add(pallet)
             reworkTran.AddNew()
             reworkTran.PalletId = palletId
-            reworkTran.PalletNumber = pallet.PalletNumber
+            reworkTran.LookupField = pallet.LookupField
             reworkTran.PalletStatusId = pallet.PalletStatusId
             reworkTran.PalletTypeId = palletTypeId
             reworkTran.FacilityId = pallet.FacilityId
@@ -140,7 +140,7 @@ Partial Public Class PrintingService
             ' The packaging adjustment runs in the same transaction as the rework. If it
             ' fails, the pallet type change is rolled back too.
             Dim adjResult As IMethodResult = PackagingInventoryAdjustmentHelper.PalletTypeReworkAdjustment(
-                MainSysArgs, palletsToreceipt, palletTypeId, trns)
+                MainSysArgs, palletsToreceipt, palletTypeId, trns, Nothing)
 
             If adjResult.Result <> IMethodResult.MethodResultStatus.Success Then
                 Throw New Exception(adjResult.ErrorMessage)
@@ -295,7 +295,7 @@ Partial Public Class PrintingService
 
                     receipt.OpenRecord(receiptId)
 
-                    rhArgs.PalletNumbers.Add(pallet.PalletNumber)
+                    rhArgs.PalletNumbers.Add(pallet.LookupField)
 
                     rhArgs.Receipt = receipt
                     rhArgs.ReceiptId = receipt.ID
@@ -314,9 +314,9 @@ Partial Public Class PrintingService
                     rHelper.SetupSupplierModule(rhArgs)
                     rHelper.SetupPlanting(rhArgs)
                     rHelper.SetupBatch(rhArgs)
-                    rHelper.CreateReceiptPacks(rhArgs, trans)
+                    rHelper.CreateReceiptPacks(rhArgs, trans, -1)
                     rHelper.ReceiptPacksToFacility(rhArgs, trans)
-                    rHelper.MovePacksToPallet(rhArgs, trans,,, skipQuantityValidation)
+                    rHelper.MovePacksToPallet(rhArgs, trans, -1, palletId, skipQuantityValidation)
                 End If
 
                 ' Each call commits on its own. Rows already amended stay amended when a later
@@ -366,7 +366,7 @@ Partial Public Class PrintingService
             offlineReceiptSyncStaging.AddNew()
             offlineReceiptSyncStaging.SerializedXmlData = serializedData
             ' Uploads are only staged as Pending here. No receipt data is applied.
-            offlineReceiptSyncStaging.OfflineReceiptSyncStatusId = OfflineReceiptSyncStatus.ReceiptSyncStatusTypes.Pending
+            offlineReceiptSyncStaging.OfflineReceiptSyncStatusId = OfflineReceiptSyncStatus.OfflineReceiptSyncStatusIndex.SyncUnprocessed
             Dim receipt As New InwardsReceipt(MainSysArgs)
             Dim openReceipt As IMethodResult = receipt.OpenRecordByInwardsReceiptNumber(receiptNumber)
 
@@ -567,8 +567,7 @@ Partial Public Class PrintingService
                 ' Create a new pallet, so that we can split the bins.
                 newPallet = newBin.CreateNewPallet(sourceBin.PalletTypeId, errMsg, newPalletId,
                     PalletStatus.PalletStatusIndex.Instore,
-                    sourceBin.InwardsReceiptId, trans, sourceBin.FacilityId,
-                    newRequired:=False)
+                    sourceBin.InwardsReceiptId, trans, sourceBin.FacilityId)
 
                 If newPallet = False Then
                     Throw New Exception(errMsg)
@@ -586,7 +585,7 @@ Partial Public Class PrintingService
                     Dim packWeight As Decimal = sourceBin.Packs(i).Weight
                     If packWeight <= remainingWeightToTip Then
                         ' Move the whole pack.
-                        With newBin.MovePackToPallet(newBin.PalletNumber, sourceBin.Packs(i).PackNumber, errMsg, trans, skipQuantityValidation:=True)
+                        With newBin.MovePackToPallet(newBin.LookupField, sourceBin.Packs(i).LookupField, errMsg, trans, skipQuantityValidation:=True)
                             If .Result <> IMethodResult.MethodResultStatus.Success Then
                                 Throw New Exception(.ErrorMessage)
                             End If
@@ -616,7 +615,7 @@ Partial Public Class PrintingService
                         ' The facility is aligned to the source bin before the move. The move
                         ' is queued on transHeader and runs when the transaction manager
                         ' processes it.
-                        If Not newBin.MovePacksToPallet(newBin.PalletNumber, (New String() {newPalletPack}).ToList, errMsg, trans, transHeader, skipQuantityValidation:=True) Then
+                        If Not newBin.MovePacksToPallet(newBin.LookupField, (New String() {newPalletPack}).ToList, errMsg, trans, transHeader, skipQuantityValidation:=True) Then
                             Throw New Exception(errMsg)
                         End If
 
@@ -647,10 +646,10 @@ Partial Public Class PrintingService
                 If sourceBin.InwardsReceiptId > 0 Then
                     ' Receipt the new pallet into the same facility that the old pallet is in.
                     Dim inwardsReceipt As New InwardsReceipt(_sysArgs, trans)
-                    If inwardsReceipt.ReceiptPalletToFacility(New String() {newBin.PalletNumber}.ToList,
+                    If inwardsReceipt.ReceiptPalletToFacility(New String() {newBin.LookupField}.ToList,
                                                            sourceBin.InwardsReceipt.DestinationFacilityId,
                                                            sourceBin.InwardsReceiptId, errMsg,
-                                                           overridePrinterValidation:=True, transaction:=trans) = False Then
+                                                           trans:=trans) = False Then
 
                         Throw New Exception("Unable to receipt pallet to facility: " & errMsg)
                     End If
@@ -687,8 +686,8 @@ Partial Public Class PrintingService
         Finally
             ' Both bins are detached from the transaction on success and on failure, so
             ' neither keeps a reference to a disposed transaction.
-            newBin.SetDbTransaction()
-            sourceBin.SetDbTransaction()
+            newBin.SetDbTransaction(Nothing)
+            sourceBin.SetDbTransaction(Nothing)
         End Try
     End Function
 

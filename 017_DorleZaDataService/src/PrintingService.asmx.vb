@@ -26,7 +26,7 @@ Partial Public Class PrintingService
 #Region "Split Pallet"
 
     ''' <summary>
-    ''' Splits packs off a source pallet onto a brand-new Loaded pallet, all inside one database
+    ''' Splits packs off a source pallet onto a brand-new Instore pallet, all inside one database
     ''' transaction. The new pallet copies the source's pallet type, inwards receipt and
     ''' facility. palletToTip must be a non-null Pallet; on success the caller sees it opened on
     ''' the new pallet. On any exception the transaction is never committed, the object event
@@ -57,7 +57,7 @@ Partial Public Class PrintingService
 
                 If Not palletToTip.CreateNewPallet(sourcePallet.PalletTypeId, _
                                              err, palletId, _
-                                             PalletStatus.PalletStatusIndex.Loaded, _
+                                             PalletStatus.PalletStatusIndex.Instore, _
                                              sourcePallet.InwardsReceiptId, _
                                              myTyper, sourcePallet.FacilityId) Then
                     ' Throwing here sends the creation error text into the Catch block, which
@@ -75,7 +75,7 @@ Partial Public Class PrintingService
                 ' as its target.
                 palletToTip.OpenRecord(palletId)
 
-                If Not palletToTip.MovePacksToPallet(palletToTip.PalletNumber, _
+                If Not palletToTip.MovePacksToPallet(palletToTip.LookupField, _
                                                      packsToTip, err, myTyper, transHeader) Then
                     Throw New ApplicationException(err)
                 End If

@@ -370,7 +370,7 @@ Partial Public Class PrintingService
     End Function
 
     Public Function GetIdentifyingTagObjectForComboControl() As DataTable Implements IPrintingService.GetIdentifyingTagObjectForComboControl
-        Return New IdentifyingTag(MainSysArgs).FetchListForComboByTagType(TagType.TagTypeIndex.Pallet, True)
+        Return New IdentifyingTag(MainSysArgs).FetchListForComboByTagType(TagType.TagTypeIndex.PackagingTag, True)
 
     End Function
 
@@ -446,7 +446,7 @@ Partial Public Class PrintingService
 
         ' The retip flag is worked out from the packrun's type. The bin list itself does not
         ' depend on it.
-        isPrepackRetip = pr.PackrunTypeId = PackrunType.PackrunTypeIndex.Retipping
+        isPrepackRetip = pr.PackrunTypeId = DorleZa.Interfaces.Enumerators.PackrunTypeIndex.PrepackRetip
         Return BinTippingHelper.GetBinsForTipping(batchId, facilityId, inwards, packrunId, MainSysArgs)
     End Function
 
@@ -507,7 +507,7 @@ Partial Public Class PrintingService
         Dim containerPallet = GetPalletByPackNumber(packNumbers.FirstOrDefault)
 
         If containerPallet.Packs.Count = 1 Then
-            palletNumber = containerPallet.PalletNumber
+            palletNumber = containerPallet.LookupField
         Else
             Dim palletTypeId = containerPallet.PalletTypeId
             Dim newPalletDt = New DataTable()
@@ -605,7 +605,7 @@ Partial Public Class PrintingService
         End If
 
         resultSuccess = True
-        Return palletRecord.PalletNumber
+        Return palletRecord.LookupField
 
 
     End Function

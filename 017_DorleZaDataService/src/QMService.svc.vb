@@ -156,7 +156,7 @@ Public Class QMService
                       "   LEFT OUTER JOIN PackrunQCLot ON Packrun.PackrunId = PackrunQCLot.PackrunId"
 
         Dim filterArguments As New DorleZa.BusinessObjects.Packrun.FilterArguments
-        filterArguments.PackrunStatusId("=") = DorleZa.BusinessObjects.Enums.PackrunStatus.Current
+        filterArguments.PackrunStatusId("=") = DorleZa.BusinessObjects.PackrunStatus.PackrunStatusIndex.Current
         filterArguments.Active("=") = True
         Dim whereStmt = Torvovia.Core.Data.CreateWhereFromArrayList(filterArguments)
 
@@ -517,13 +517,13 @@ Public Class QMService
 
         If activeOnly Then
             If useCurrentStatusAsActive Then
-                filterArguments.PackrunStatusId("=") = DorleZa.BusinessObjects.Enums.PackrunStatus.Current
+                filterArguments.PackrunStatusId("=") = DorleZa.BusinessObjects.PackrunStatus.PackrunStatusIndex.Current
             Else
                 filterArguments.Active("=") = True
-                filterArguments.PackrunStatusId("<>") = DorleZa.BusinessObjects.Enums.PackrunStatus.Complete
+                filterArguments.PackrunStatusId("<>") = DorleZa.BusinessObjects.PackrunStatus.PackrunStatusIndex.Completed
             End If
         Else
-            filterArguments.PackrunStatusId("<>") = DorleZa.BusinessObjects.Enums.PackrunStatus.Complete
+            filterArguments.PackrunStatusId("<>") = DorleZa.BusinessObjects.PackrunStatus.PackrunStatusIndex.Completed
         End If
 
         If qcLotOnly Then filterArguments.FilterParameters.Add(New Torvovia.Core.FilterParameter("PackrunQCLotId", False))

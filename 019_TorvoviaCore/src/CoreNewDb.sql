@@ -503,6 +503,7 @@ CREATE TABLE [Core].[EmailBacklog] (
   [FromAddress] NVARCHAR(255) DEFAULT '', [ToAddress] NVARCHAR(MAX) DEFAULT '', [CcAddress] NVARCHAR(MAX) DEFAULT '',
   [BccAddress] NVARCHAR(MAX) DEFAULT '', [Subject] NVARCHAR(1000) DEFAULT '', [Body] NVARCHAR(MAX) DEFAULT '',
   [BodyIsHtml] BIT DEFAULT 0, [EmailBacklogStatus] INT DEFAULT 0, [SendResult] NVARCHAR(MAX) DEFAULT '',
+  [ReportTypeId] INT DEFAULT 0, [ReportId] INT DEFAULT 0,
   [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
   [ConcurTimeStamp] ROWVERSION NOT NULL
 )

@@ -186,6 +186,24 @@ Partial Public Class EmailBacklog
                 SetFilter(TABLE_NAME, "SendResult", DbType.String, value, arithOperator)
             End Set
         End Property
+
+        Public Property [ReportTypeId](Optional ByVal arithOperator As String = "=") As Integer
+            Get
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "ReportTypeId", 0)
+            End Get
+            Set(ByVal value As Integer)
+                SetFilter(TABLE_NAME, "ReportTypeId", DbType.Int32, value, arithOperator)
+            End Set
+        End Property
+
+        Public Property [ReportIds](Optional ByVal arithOperator As String = "=") As List(Of Integer)
+            Get
+                Return GetFilterValue(Of List(Of Integer))(TABLE_NAME, "ReportIds", New List(Of Integer))
+            End Get
+            Set(ByVal value As List(Of Integer))
+                SetFilter(TABLE_NAME, "ReportId", DbType.Int32, value, arithOperator, "ReportIds", "ReportIds")
+            End Set
+        End Property
     End Class
 
 #End Region

@@ -22,6 +22,7 @@ Namespace Enumerators
         SingleCropJobCard = 15
         Standard = 16
         SupplierProduce = 17
+        Repack = 18 ' value not given by any caller
     End Enum
 
 End Namespace

@@ -10,7 +10,7 @@ Namespace InvoiceDataProviders
             Dim dpPlaces As Integer = Registry.AppReg(sysArgs, dbTrans).PaymentPricingDecimalPoints
             Dim ds As New DataTable
             Dim paymentAccountCosts = FetchPaymentAccountCosts(sysArgs, dbTrans, fargs)
-            Dim costLookup = paymentAccountCosts.AsEnumerable.ToLookup(Function(dr) Util.GroupData(dr, CostLookupFields))
+            Dim costLookup = paymentAccountCosts.AsEnumerable.ToLookup(Function(dr) BusinessObjects.Util.GroupData(dr, CostLookupFields))
 
             ' then retreive the list of payments that we will hav to apply those settings to
             Dim paymentTable = FetchRequiredPayments(sysArgs, dbTrans)
@@ -74,7 +74,7 @@ Namespace InvoiceDataProviders
             Dim ds As DataTable = sourceTable.Clone
             Dim uniqueFields As String() = PricingKey.GetUniqueFieldNames(New PricingKey.PricingKeyOptions()).ToArray
             Dim updates As New List(Of DataRow)
-            For Each grp In sourceTable.AsEnumerable.GroupBy(Function(dr) Util.GroupData(dr, uniqueFields))
+            For Each grp In sourceTable.AsEnumerable.GroupBy(Function(dr) BusinessObjects.Util.GroupData(dr, uniqueFields))
                 ' Starts from the first row, so on a tie the earliest row in the group stays the
                 ' reference.
                 Dim maxPaymentInvoiceId As DataRow = grp.First
@@ -87,7 +87,7 @@ Namespace InvoiceDataProviders
                 For Each gr In grp.Where(Function(dr) dr.NzInt("PaymentInvoiceId") = maxPaymentInvoiceId.NzInt("PaymentInvoiceId"))
                     Dim newRow As DataRow = ds.NewRow
                     If localFirstGroupLine Is Nothing Then localFirstGroupLine = gr
-                    For Each oldValue In Util.ZipColumnsAndValues(gr)
+                    For Each oldValue In BusinessObjects.Util.ZipColumnsAndValues(gr)
                         ' handle columns that are group totals
                         If {"Advanced", "PaymentDue"}.Contains(oldValue.Item1.ColumnName) Then
                             If localFirstGroupLine Is gr Then
@@ -136,7 +136,7 @@ Namespace InvoiceDataProviders
             For Each dr As DataRow In dataSource.Rows
                 ' A missing key gives an empty sequence, so rows with no matching costs keep their
                 ' existing cost columns, which start at 0.
-                Dim costs As IEnumerable(Of DataRow) = costLookup(Util.GroupData(dr, CostLookupFields))
+                Dim costs As IEnumerable(Of DataRow) = costLookup(BusinessObjects.Util.GroupData(dr, CostLookupFields))
 
                 ' TotalPaymentAccountCosts
                 ' PaymentAccountCostPerUnit
@@ -160,11 +160,11 @@ Namespace InvoiceDataProviders
                         Dim rateBase As Decimal = 0.0
                         For Each costRow In costGrp
                             Select Case ChargeMethod.GetUnitType(costRow.NzInt("ChargeMethodId"))
-                                Case ChargeMethod.UnitType.SoldWeightUnrounded
+                                Case ChargeMethod.UnitType.Kgs
                                     rateBase = weight
-                                Case ChargeMethod.UnitType.SoldTceUnrounded
+                                Case ChargeMethod.UnitType.Tces
                                     rateBase = tce
-                                Case ChargeMethod.UnitType.SoldUnitsUnrounded
+                                Case ChargeMethod.UnitType.Units
                                     rateBase = qty
                             End Select
                         Next

@@ -10,17 +10,17 @@ Namespace InvoiceDataProviders
             ' added.
             Select Case paymentTypeId
 
-                Case PaymentType.DICT.BinAdvance.Id
+                Case PaymentType.PaymentTypeIndex.BinAdvance
                     Dim fa As New vw_RiceBinAdvanceRemittanceAdvice.FilterArguments()
                     fa.InvoiceDate("<=") = paymentInvoice.InvoiceDate
                     fa.PaymentAccountId("=") = paymentInvoice.PaymentAccountId
                     sourceTable = (New vw_RiceBinAdvanceRemittanceAdvice(sysArgs, Nothing)).GetBinAdvanceInfoForInvoice(fa)
                     sourceTable = GroupToPlantingAndPaymentAccount(paymentInvoice, sourceTable)
-                Case PaymentType.DICT.Progress.Id
+                Case PaymentType.PaymentTypeIndex.Progress
                     Dim fa As New PaymentInvoice.FilterArguments()
                     fa.InvoiceDate("<=") = paymentInvoice.InvoiceDate
                     fa.PaymentAccountId("=") = paymentInvoice.PaymentAccountId
-                    fa.AddParameter("[dbo].[PaymentAccountPayment]", "PaymentTypeId", PaymentType.DICT.Progress.Id)
+                    fa.AddParameter("[dbo].[PaymentAccountPayment]", "PaymentTypeId", CInt(PaymentType.PaymentTypeIndex.Progress))
                     sourceTable = (New vw_RiceProgressRemittanceAdvice(sysArgs, Nothing)).GetProgessInfoForInvoice(fa)
                     sourceTable = GroupToPlantingAndPaymentAccount(paymentInvoice, sourceTable)
             End Select

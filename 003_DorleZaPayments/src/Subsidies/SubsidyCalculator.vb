@@ -70,9 +70,9 @@ Public Class SubsidyCalculator
                     DeleteExistingRecords(subsidyParent.ID).ThrowIfError()
 
                     Select Case subsidyParent.SubsidyTypeId
-                        Case BusinessObjects.Subsidy.SubsidyType.Packruns
+                        Case SubsidyType.SubsidyTypeIndex.Packrun
                             CalculatePackrunSubsidy(subsidyParent).ThrowIfError()
-                        Case BusinessObjects.Subsidy.SubsidyType.InwardsReceipts
+                        Case SubsidyType.SubsidyTypeIndex.InwardsReceipt
                             CalculateReceiptSubsidy(subsidyParent).ThrowIfError()
                         ' Other types get no new rows, but their old rows were still deleted
                         ' above.

@@ -5,6 +5,7 @@ using System.Data.Common;
 using System.Linq;
 using Torvovia.Core;
 using Torvovia.Interfaces;
+using Util = Torvovia.Core.Util;
 using DorleZa.BusinessObjects;
 using DorleZa.Interfaces;
 
@@ -95,7 +96,7 @@ namespace DorleZa.ApplicationLogic.Costs
                         var dataTableCharacteristics = new DataTable();
                         if (dataTable != null && dataTable.Rows.Count > 0)
                         {
-                            dataTableCharacteristics = _calculator.ValidateDataRowsForOperationalCost(OperationalCostCalculator.CostLineCalculationMethod.TemplateLine, line.SundryCostTypeId, (int)line.ID, dataTable);
+                            dataTableCharacteristics = _calculator.ValidateDataRowsForOperationalCost((int)CharacteristicParent.CharacteristicParentIndex.Template, line.SundryCostTypeId, (int)line.ID, dataTable);
                         }
 
                         if (instance.CostLinesExist(line.GetBaseDataRow()))
@@ -149,7 +150,7 @@ namespace DorleZa.ApplicationLogic.Costs
                             if (retv.Result != IMethodResult.MethodResultStatus.Success)
                                 return retv;
                             InsertedCostRecordId = (int)cost.ID;
-                            costChargeMethodParentType = (int)CharacteristicParent.CharacteristicParentIndex.PurchaseOrderOperationalCost;
+                            costChargeMethodParentType = (int)CharacteristicParent.CharacteristicParentIndex.PurchaseOrder;
                         }
                         else if (type == typeof(Packrun))
                         {
@@ -181,7 +182,7 @@ namespace DorleZa.ApplicationLogic.Costs
                             if (retv.Result != IMethodResult.MethodResultStatus.Success)
                                 return retv;
                             InsertedCostRecordId = (int)cost.ID;
-                            costChargeMethodParentType = (int)CharacteristicParent.CharacteristicParentIndex.PackRunCost;
+                            costChargeMethodParentType = (int)CharacteristicParent.CharacteristicParentIndex.Packrun;
                         }
                         else if (type == typeof(Despatch))
                         {
@@ -221,7 +222,7 @@ namespace DorleZa.ApplicationLogic.Costs
                             if (retv.Result != IMethodResult.MethodResultStatus.Success)
                                 return retv;
                             InsertedCostRecordId = (int)cost.ID;
-                            costChargeMethodParentType = (int)CharacteristicParent.CharacteristicParentIndex.DespatchCost;
+                            costChargeMethodParentType = (int)CharacteristicParent.CharacteristicParentIndex.Despatch;
 
                         }
                         else if (type == typeof(DebitNote))
@@ -262,7 +263,7 @@ namespace DorleZa.ApplicationLogic.Costs
                             if (retv.Result != IMethodResult.MethodResultStatus.Success)
                                 return retv;
                             InsertedCostRecordId = (int)cost.ID;
-                            costChargeMethodParentType = (int)CharacteristicParent.CharacteristicParentIndex.DebitNoteCost;
+                            costChargeMethodParentType = (int)CharacteristicParent.CharacteristicParentIndex.Debit;
 
                         }
                         else if (type == typeof(CreditNote))
@@ -297,7 +298,7 @@ namespace DorleZa.ApplicationLogic.Costs
                             if (retv.Result != IMethodResult.MethodResultStatus.Success)
                                 return retv;
                             InsertedCostRecordId = (int)cost.ID;
-                            costChargeMethodParentType = (int)CharacteristicParent.CharacteristicParentIndex.CreditNoteCost;
+                            costChargeMethodParentType = (int)CharacteristicParent.CharacteristicParentIndex.Credit;
                         }
                         else if (type == typeof(MasterPurchaseOrder))
                         {
@@ -336,7 +337,7 @@ namespace DorleZa.ApplicationLogic.Costs
                             if (retv.Result != IMethodResult.MethodResultStatus.Success)
                                 return retv;
                             InsertedCostRecordId = (int)cost.ID;
-                            costChargeMethodParentType = (int)CharacteristicParent.CharacteristicParentIndex.MasterPurchaseOrderCost;
+                            costChargeMethodParentType = (int)CharacteristicParent.CharacteristicParentIndex.MasterPurchaseOrder;
                         }
 
                         retv = this.CreateCostCharacteristicsFromTemplate((CharacteristicParent.CharacteristicParentIndex)costChargeMethodParentType, InsertedCostRecordId, line);
@@ -431,8 +432,8 @@ namespace DorleZa.ApplicationLogic.Costs
             paymentAccount.SetDbTransaction(_tran);
             var cost = new PaymentAccountOperationalCost(_sysArgs, _tran);
             var filterArguments = new PaymentAccountOperationalCost.FilterArguments();
-            filterArguments.PaymentAccountId.Equals((int)paymentAccount.ID);
-            filterArguments.SundryCostTypeId.Equals(line.SundryCostTypeId);
+            filterArguments.set_PaymentAccountId("=", (int)paymentAccount.ID);
+            filterArguments.set_SundryCostTypeId("=", line.SundryCostTypeId);
 
             if (cost.RecordExists(filterArguments))
             {
@@ -518,8 +519,8 @@ namespace DorleZa.ApplicationLogic.Costs
             paymentPool.SetDbTransaction(_tran);
             var cost = new PaymentPoolOperationalCost(_sysArgs, _tran);
             var filterArguments = new PaymentPoolOperationalCost.FilterArguments();
-            filterArguments.PaymentPoolId.Equals((int)paymentPool.ID);
-            filterArguments.SundryCostTypeId.Equals(line.SundryCostTypeId);
+            filterArguments.set_PaymentPoolId("=", (int)paymentPool.ID);
+            filterArguments.set_SundryCostTypeId("=", line.SundryCostTypeId);
 
             if (cost.RecordExists(filterArguments))
             {
@@ -544,7 +545,7 @@ namespace DorleZa.ApplicationLogic.Costs
             if (retv.Result != IMethodResult.MethodResultStatus.Success)
                 return retv;
 
-            retv = this.CreateCostCharacteristicsFromTemplate(CharacteristicParent.CharacteristicParentIndex.PaymentPoolOperationalCost, (int)cost.ID, line, false);
+            retv = this.CreateCostCharacteristicsFromTemplate(CharacteristicParent.CharacteristicParentIndex.PaymentPool, (int)cost.ID, line, false);
 
             if (!retv.IsSuccessful)
             {

@@ -11,25 +11,25 @@ namespace DorleZa.ApplicationLogic.Costs
         {
             switch (characteristicParentId)
             {
-                case (int)CharacteristicParent.CharacteristicParentIndex.CreditNoteIndex:
+                case (int)CharacteristicParent.CharacteristicParentIndex.Credit:
                     return new CreditNoteOperationalCost(sysArgs, dbTrans);
-                case (int)CharacteristicParent.CharacteristicParentIndex.DebitNoteIndex:
+                case (int)CharacteristicParent.CharacteristicParentIndex.Debit:
                     return new DebitNoteOperationalCost(sysArgs, dbTrans);
-                case (int)CharacteristicParent.CharacteristicParentIndex.DespatchIndex:
+                case (int)CharacteristicParent.CharacteristicParentIndex.Despatch:
                     return new DespatchSundryCost(sysArgs, dbTrans);
-                case (int)CharacteristicParent.CharacteristicParentIndex.PackrunIndex:
+                case (int)CharacteristicParent.CharacteristicParentIndex.Packrun:
                     return new PackrunOperationalCost(sysArgs, dbTrans);
-                case (int)CharacteristicParent.CharacteristicParentIndex.PaymentAccountIndex2:
+                case (int)CharacteristicParent.CharacteristicParentIndex.PaymentAccountOperationalCost:
                     return new PaymentAccountOperationalCost(sysArgs, dbTrans);
-                case (int)CharacteristicParent.CharacteristicParentIndex.PurchaseOrderIndex:
+                case (int)CharacteristicParent.CharacteristicParentIndex.PurchaseOrder:
                     return new PurchaseOrderSundryCost(sysArgs, dbTrans);
-                case (int)CharacteristicParent.CharacteristicParentIndex.MasterPurchaseOrderIndex:
+                case (int)CharacteristicParent.CharacteristicParentIndex.MasterPurchaseOrder:
                     return new MasterPurchaseOrderOperationalCost(sysArgs, dbTrans);
-                case (int)CharacteristicParent.CharacteristicParentIndex.PaymentAccountIndex:
+                case (int)CharacteristicParent.CharacteristicParentIndex.PaymentAccount:
                     return new PaymentAccount(sysArgs, dbTrans);
-                case (int)CharacteristicParent.CharacteristicParentIndex.OperationalCostTemplateIndex:
+                case (int)CharacteristicParent.CharacteristicParentIndex.Template:
                     return new OperationalCostTemplate(sysArgs, dbTrans);
-                case (int)CharacteristicParent.CharacteristicParentIndex.PaymentPoolIndex:
+                case (int)CharacteristicParent.CharacteristicParentIndex.PaymentPool:
                     return new PaymentPoolOperationalCost(sysArgs, dbTrans);
                 default:
                     return null;

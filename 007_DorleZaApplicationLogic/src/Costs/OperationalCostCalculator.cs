@@ -8,7 +8,6 @@ using System.Data;
 using System.Linq;
 using DorleZa.BusinessObjects.BusinessObjectHelpers;
 using static DorleZa.BusinessObjects.Util;
-using static DorleZa.BusinessObjects.EnumerableExtensions;
 using DorleZa.BusinessObjects.RadQueryBuilder;
 using DorleZa.Interfaces;
 using DorleZa.Interfaces.Structures;
@@ -217,12 +216,12 @@ namespace DorleZa.ApplicationLogic.Costs
 
                 // fetch data
                 DespatchSundryCost.FilterArguments fargs = new DespatchSundryCost.FilterArguments();
-                fargs.Exported = false;
+                fargs.set_Exported("=", false);
 
                 int daysBack = Registry.AppReg(mSysArgs, tran).OperationalCostsDaysBackToCalculate;
 
                 if (UseService && daysBack > 0)
-                    fargs.CreatedDateTimeRangeSet(from:DateTime.Now.AddDays((-daysBack)), to:DateTime.Now);
+                    fargs.CreatedDateTimeRangeSet(fromDate:DateTime.Now.AddDays((-daysBack)), toDate:DateTime.Now);
 
                 DespatchSundryCosts = FetchDespatchOperationalCosts(fargs);
 
@@ -313,7 +312,7 @@ namespace DorleZa.ApplicationLogic.Costs
             System.Data.DataTable palletTable = FetchDespatchCostCalculationData(new int[] { despatchId });
             SundryCostType.FilterArguments fargs = new SundryCostType.FilterArguments();
 
-            fargs.Id = sundryCostTypeId;
+            fargs.set_Id("=", sundryCostTypeId);
 
             int characteristicParentId = RadQueryBuilderUtils.BuildQuery(new SundryCostType(mSysArgs, mDbTransaction))
                 .Select<SundryCostType>("ChargeMethodId")
@@ -368,7 +367,7 @@ namespace DorleZa.ApplicationLogic.Costs
             foreach (var batch in despatchIds.Distinct().InBatches(1000))
             {
                 var fargs = new vw_DespatchCostCalculation.FilterArguments();
-                fargs.DespatchIds = batch.ToList();
+                fargs.set_DespatchIds("=", batch.ToList());
                 dt.Merge(FetchDespatchCostCalculationData(fargs));
             }
 
@@ -399,8 +398,8 @@ namespace DorleZa.ApplicationLogic.Costs
             {
                 DespatchSundryCost.FilterArguments fargs = new DespatchSundryCost.FilterArguments();
 
-                fargs.DespatchIds = batch.ToList();
-                fargs.Exported = false;
+                fargs.set_DespatchIds("=", batch.ToList());
+                fargs.set_Exported("=", false);
 
                 dt.Merge(FetchDespatchOperationalCosts(fargs));
             }
@@ -422,8 +421,8 @@ namespace DorleZa.ApplicationLogic.Costs
             {
                 DespatchSundryCost.FilterArguments fargs = new DespatchSundryCost.FilterArguments();
 
-                fargs.Ids = batch.ToList();
-                fargs.Exported = false;
+                fargs.set_Ids("=", batch.ToList());
+                fargs.set_Exported("=", false);
 
                 dt.Merge(FetchDespatchOperationalCosts(fargs));
             }
@@ -542,12 +541,12 @@ namespace DorleZa.ApplicationLogic.Costs
                 // fetch data
 
                 PackrunOperationalCost.FilterArguments fargs = new PackrunOperationalCost.FilterArguments();
-                fargs.Exported = false;
+                fargs.set_Exported("=", false);
 
                 int daysBack = Registry.AppReg(mSysArgs, tran).OperationalCostsDaysBackToCalculate;
 
                 if (UseService && daysBack > 0)
-                    fargs.CreatedDateTimeRangeSet(from: DateTime.Now.AddDays((-daysBack)), to: DateTime.Now);
+                    fargs.CreatedDateTimeRangeSet(fromDate: DateTime.Now.AddDays((-daysBack)), toDate: DateTime.Now);
 
                 PackrunOperationalCosts = FetchPackrunOperationalCosts(fargs);
 
@@ -639,7 +638,7 @@ namespace DorleZa.ApplicationLogic.Costs
             System.Data.DataTable palletTable = FetchPackrunCostCalculationData(new int[] { packrunId });
             SundryCostType.FilterArguments fargs = new SundryCostType.FilterArguments();
 
-            fargs.Id = sundryCostTypeId;
+            fargs.set_Id("=", sundryCostTypeId);
 
             int characteristicParentId = RadQueryBuilderUtils.BuildQuery(new SundryCostType(mSysArgs, mDbTransaction))
                 .Select<SundryCostType>("ChargeMethodId")
@@ -718,12 +717,12 @@ namespace DorleZa.ApplicationLogic.Costs
             foreach (var batch in packrunIds.Distinct().InBatches(1000))
             {
                 var fargs = new vw_PackrunCostCalculation.FilterArguments();
-                fargs.PackrunIds = batch.ToList();
+                fargs.set_PackrunIds("=", batch.ToList());
                 fargs.set_PalletId(">", -1);
                 dt.Merge(FetchPackrunCostCalculationData(fargs));
 
                 var fargs1 = new vw_PackrunCostCalculation.FilterArguments();
-                fargs1.TippedPackrunIds = batch.ToList();
+                fargs1.set_TippedPackrunIds("=", batch.ToList());
                 dt.Merge(FetchPackrunCostCalculationData(fargs1));
             }
 
@@ -754,8 +753,8 @@ namespace DorleZa.ApplicationLogic.Costs
             {
                 PackrunOperationalCost.FilterArguments fargs = new PackrunOperationalCost.FilterArguments();
 
-                fargs.PackrunIds = batch.ToList();
-                fargs.Exported = false;
+                fargs.set_PackrunIds("=", batch.ToList());
+                fargs.set_Exported("=", false);
 
                 dt.Merge(FetchPackrunOperationalCosts(fargs));
             }
@@ -777,8 +776,8 @@ namespace DorleZa.ApplicationLogic.Costs
             {
                 PackrunOperationalCost.FilterArguments fargs = new PackrunOperationalCost.FilterArguments();
 
-                fargs.Ids = batch.ToList();
-                fargs.Exported = false;
+                fargs.set_Ids("=", batch.ToList());
+                fargs.set_Exported("=", false);
 
                 dt.Merge(FetchPackrunOperationalCosts(fargs));
             }
@@ -894,12 +893,12 @@ namespace DorleZa.ApplicationLogic.Costs
 
                 // fetch data
                 CreditNoteOperationalCost.FilterArguments fargs = new CreditNoteOperationalCost.FilterArguments();
-                fargs.Exported = false;
+                fargs.set_Exported("=", false);
 
                 int daysBack = Registry.AppReg(mSysArgs, tran).OperationalCostsDaysBackToCalculate;
 
                 if (UseService && daysBack > 0)
-                    fargs.CreatedDateTimeRangeSet(from: DateTime.Now.AddDays((-daysBack)), to: DateTime.Now);
+                    fargs.CreatedDateTimeRangeSet(fromDate: DateTime.Now.AddDays((-daysBack)), toDate: DateTime.Now);
 
                 CreditNoteOperationalCosts = FetchCreditNoteOperationalCosts(fargs);
 
@@ -987,7 +986,7 @@ namespace DorleZa.ApplicationLogic.Costs
             System.Data.DataTable palletTable = FetchCreditNoteCostCalculationData(new int[] { creditNoteId });
             SundryCostType.FilterArguments fargs = new SundryCostType.FilterArguments();
 
-            fargs.Id = sundryCostTypeId;
+            fargs.set_Id("=", sundryCostTypeId);
 
             int characteristicParentId = RadQueryBuilderUtils.BuildQuery(new SundryCostType(mSysArgs, mDbTransaction))
                 .Select<SundryCostType>("ChargeMethodId")
@@ -1039,7 +1038,7 @@ namespace DorleZa.ApplicationLogic.Costs
             foreach (var batch in creditNoteIds.Distinct().InBatches(1000))
             {
                 var fargs = new vw_CreditNoteCostCalculation.FilterArguments();
-                fargs.CreditNoteIds = batch.ToList();
+                fargs.set_CreditNoteIds("=", batch.ToList());
                 dt.Merge(FetchCreditNoteCostCalculationData(fargs));
             }
 
@@ -1070,8 +1069,8 @@ namespace DorleZa.ApplicationLogic.Costs
             {
                 CreditNoteOperationalCost.FilterArguments fargs = new CreditNoteOperationalCost.FilterArguments();
 
-                fargs.CreditNoteIds = batch.ToList();
-                fargs.Exported = false;
+                fargs.set_CreditNoteIds("=", batch.ToList());
+                fargs.set_Exported("=", false);
 
                 dt.Merge(FetchCreditNoteOperationalCosts(fargs));
             }
@@ -1093,8 +1092,8 @@ namespace DorleZa.ApplicationLogic.Costs
             {
                 CreditNoteOperationalCost.FilterArguments fargs = new CreditNoteOperationalCost.FilterArguments();
 
-                fargs.Ids = batch.ToList();
-                fargs.Exported = false;
+                fargs.set_Ids("=", batch.ToList());
+                fargs.set_Exported("=", false);
 
                 dt.Merge(FetchCreditNoteOperationalCosts(fargs));
             }
@@ -1210,12 +1209,12 @@ namespace DorleZa.ApplicationLogic.Costs
 
                 // fetch data
                 DebitNoteOperationalCost.FilterArguments fargs = new DebitNoteOperationalCost.FilterArguments();
-                fargs.Exported = false;
+                fargs.set_Exported("=", false);
 
                 int daysBack = Registry.AppReg(mSysArgs, tran).OperationalCostsDaysBackToCalculate;
 
                 if (UseService && daysBack > 0)
-                    fargs.CreatedDateTimeRangeSet(from: DateTime.Now.AddDays((-daysBack)), to: DateTime.Now);
+                    fargs.CreatedDateTimeRangeSet(fromDate: DateTime.Now.AddDays((-daysBack)), toDate: DateTime.Now);
 
                 DebitNoteOperationalCosts = FetchDebitNoteOperationalCosts(fargs);
 
@@ -1305,7 +1304,7 @@ namespace DorleZa.ApplicationLogic.Costs
             System.Data.DataTable palletTable = FetchDebitNoteCostCalculationData(new int[] { debitNoteId });
             SundryCostType.FilterArguments fargs = new SundryCostType.FilterArguments();
 
-            fargs.Id = sundryCostTypeId;
+            fargs.set_Id("=", sundryCostTypeId);
 
             int characteristicParentId = RadQueryBuilderUtils.BuildQuery(new SundryCostType(mSysArgs, mDbTransaction))
                 .Select<SundryCostType>("ChargeMethodId")
@@ -1358,7 +1357,7 @@ namespace DorleZa.ApplicationLogic.Costs
             foreach (var batch in DebitNoteIds.Distinct().InBatches(1000))
             {
                 var fargs = new vw_DebitNoteCostCalculation.FilterArguments();
-                fargs.DebitNoteIds = batch.ToList();
+                fargs.set_DebitNoteIds("=", batch.ToList());
                 dt.Merge(FetchDebitNoteCostCalculationData(fargs));
             }
 
@@ -1389,8 +1388,8 @@ namespace DorleZa.ApplicationLogic.Costs
             {
                 DebitNoteOperationalCost.FilterArguments fargs = new DebitNoteOperationalCost.FilterArguments();
 
-                fargs.DebitNoteIds = batch.ToList();
-                fargs.Exported = false;
+                fargs.set_DebitNoteIds("=", batch.ToList());
+                fargs.set_Exported("=", false);
 
                 dt.Merge(FetchDebitNoteOperationalCosts(fargs));
             }
@@ -1412,8 +1411,8 @@ namespace DorleZa.ApplicationLogic.Costs
             {
                 DebitNoteOperationalCost.FilterArguments fargs = new DebitNoteOperationalCost.FilterArguments();
 
-                fargs.Ids = batch.ToList();
-                fargs.Exported = false;
+                fargs.set_Ids("=", batch.ToList());
+                fargs.set_Exported("=", false);
 
                 dt.Merge(FetchDebitNoteOperationalCosts(fargs));
             }
@@ -1534,12 +1533,12 @@ namespace DorleZa.ApplicationLogic.Costs
 
                 // fetch data
                 PurchaseOrderSundryCost.FilterArguments fargs = new PurchaseOrderSundryCost.FilterArguments();
-                fargs.Exported = false;
+                fargs.set_Exported("=", false);
 
                 int daysBack = Registry.AppReg(mSysArgs, tran).OperationalCostsDaysBackToCalculate;
 
                 if (UseService &&  daysBack > 0)
-                    fargs.CreatedDateTimeRangeSet(from: DateTime.Now.AddDays((-daysBack)), to: DateTime.Now);
+                    fargs.CreatedDateTimeRangeSet(fromDate: DateTime.Now.AddDays((-daysBack)), toDate: DateTime.Now);
 
                 PurchaseOrderSundryCosts = FetchPurchaseOrderOperationalCosts(fargs);
 
@@ -1660,7 +1659,7 @@ namespace DorleZa.ApplicationLogic.Costs
             DataTable purchaseOrderLines = FetchPurchaseOrderLineData(new int[] { purchaseOrderId });
 
             SundryCostType.FilterArguments fargs = new SundryCostType.FilterArguments();
-            fargs.Id = sundryCostTypeId;
+            fargs.set_Id("=", sundryCostTypeId);
 
             int characteristicParentId = RadQueryBuilderUtils.BuildQuery(new SundryCostType(mSysArgs, mDbTransaction))
                 .Select<SundryCostType>("ChargeMethodId")
@@ -1732,7 +1731,7 @@ namespace DorleZa.ApplicationLogic.Costs
             foreach (var batch in purchaseOrderIds.Distinct().InBatches(1000))
             {
                 var fargs = new vw_PurchaseOrderCostCalculation.FilterArguments();
-                fargs.PurchaseOrderIds = batch.ToList();
+                fargs.set_PurchaseOrderIds("=", batch.ToList());
                 dt.Merge(FetchPurchaseOrderCostCalculationData(fargs));
             }
 
@@ -1763,8 +1762,8 @@ namespace DorleZa.ApplicationLogic.Costs
             {
                 PurchaseOrderSundryCost.FilterArguments fargs = new PurchaseOrderSundryCost.FilterArguments();
 
-                fargs.PurchaseOrderIds = batch.ToList();
-                fargs.Exported = false;
+                fargs.set_PurchaseOrderIds("=", batch.ToList());
+                fargs.set_Exported("=", false);
 
                 dt.Merge(FetchPurchaseOrderOperationalCosts(fargs));
             }
@@ -1786,8 +1785,8 @@ namespace DorleZa.ApplicationLogic.Costs
             {
                 PurchaseOrderSundryCost.FilterArguments fargs = new PurchaseOrderSundryCost.FilterArguments();
 
-                fargs.Ids = batch.ToList();
-                fargs.Exported = false;
+                fargs.set_Ids("=", batch.ToList());
+                fargs.set_Exported("=", false);
 
                 dt.Merge(FetchPurchaseOrderOperationalCosts(fargs));
             }
@@ -1822,7 +1821,7 @@ namespace DorleZa.ApplicationLogic.Costs
             {
                 var fargs = new PurchaseOrderLine.FilterArguments();
 
-                fargs.PurchaseOrderIds = batch.ToList();
+                fargs.set_PurchaseOrderIds("=", batch.ToList());
 
                 var cmd = new PurchaseOrderLine(mSysArgs, mDbTransaction).ListAsDataTableFull(fargs);
                 dt.Merge(cmd);
@@ -1929,7 +1928,7 @@ namespace DorleZa.ApplicationLogic.Costs
                 int daysBack = Registry.AppReg(mSysArgs, tran).OperationalCostsDaysBackToCalculate;
 
                 if (UseService && daysBack > 0)
-                    fargs.CreatedDateTimeRangeSet(from: DateTime.Now.AddDays((-daysBack)), to: DateTime.Now);
+                    fargs.CreatedDateTimeRangeSet(fromDate: DateTime.Now.AddDays((-daysBack)), toDate: DateTime.Now);
 
                 CostData = FetchMasterPurchaseOrderOperationalCosts(fargs);
 
@@ -2024,7 +2023,7 @@ namespace DorleZa.ApplicationLogic.Costs
                     new List<int>() { masterPurchaseOrderId });
 
             SundryCostType.FilterArguments fargs = new SundryCostType.FilterArguments();
-            fargs.Id = sundryCostTypeId;
+            fargs.set_Id("=", sundryCostTypeId);
 
             int characteristicParentId = RadQueryBuilderUtils.BuildQuery(new SundryCostType(mSysArgs, mDbTransaction))
                 .Select<SundryCostType>("ChargeMethodId")
@@ -2089,7 +2088,7 @@ namespace DorleZa.ApplicationLogic.Costs
             {
                 MasterPurchaseOrderOperationalCost.FilterArguments fargs = new MasterPurchaseOrderOperationalCost.FilterArguments();
 
-                fargs.Ids = batch.ToList();
+                fargs.set_Ids("=", batch.ToList());
 
                 dt.Merge(FetchMasterPurchaseOrderOperationalCosts(fargs));
             }
@@ -2110,7 +2109,7 @@ namespace DorleZa.ApplicationLogic.Costs
             {
                 MasterPurchaseOrderOperationalCost.FilterArguments fargs = new MasterPurchaseOrderOperationalCost.FilterArguments();
 
-                fargs.MasterPurchaseOrderIds = batch.ToList();
+                fargs.set_MasterPurchaseOrderIds("=", batch.ToList());
 
                 dt.Merge(FetchMasterPurchaseOrderOperationalCosts(fargs));
             }
@@ -2191,7 +2190,7 @@ namespace DorleZa.ApplicationLogic.Costs
                 IMethodResult result = new MethodResult(IMethodResult.MethodResultStatus.Good);
 
                 PaymentPoolOperationalCost.FilterArguments fargs = new PaymentPoolOperationalCost.FilterArguments();
-                fargs.PaymentPoolId = paymentPoolId;
+                fargs.set_PaymentPoolId("=", paymentPoolId);
 
                 DataTable ppData = RadQueryBuilderUtils.BuildQuery(new PaymentPoolOperationalCost(mSysArgs, mDbTransaction))
                 .InnerJoin<PaymentPoolOperationalCost>(new SundryCostType(), "", "")

@@ -32,73 +32,73 @@ namespace DorleZa.ApplicationLogic.Costs
             {
                 switch (characteristic.CharacteristicTypeId)
                 {
-                    case (int)CharacteristicType.CharacteristicTypeIndex.BrandTypeIndex:
+                    case (int)CharacteristicType.CharacteristicTypeIndex.Brand:
                         result += CompareIdValues(a.NzInt("BrandId"), (List<object>)characteristic.CharacteristicValueIds);
                         break;
-                    case (int)CharacteristicType.CharacteristicTypeIndex.MarketerTypeIndex:
+                    case (int)CharacteristicType.CharacteristicTypeIndex.GrowerMarketer:
                         result += CompareIdValues(a.NzInt("MarketerId"), (List<object>)characteristic.CharacteristicValueIds);
                         break;
-                    case (int)CharacteristicType.CharacteristicTypeIndex.GradeTypeIndex:
+                    case (int)CharacteristicType.CharacteristicTypeIndex.Grade:
                         result += CompareIdValues(a.NzInt("GradeId"), (List<object>)characteristic.CharacteristicValueIds);
                         break;
-                    case (int)CharacteristicType.CharacteristicTypeIndex.GrowingMethodTypeIndex:
+                    case (int)CharacteristicType.CharacteristicTypeIndex.GrowingMethod:
                         result += CompareIdValues(a.NzInt("GrowingMethodId"), (List<object>)characteristic.CharacteristicValueIds);
                         break;
-                    case (int)CharacteristicType.CharacteristicTypeIndex.PackTypeTypeIndex:
+                    case (int)CharacteristicType.CharacteristicTypeIndex.PackType:
                         result += CompareIdValues(a.NzInt("PackTypeId"), (List<object>)characteristic.CharacteristicValueIds);
                         break;
-                    case (int)CharacteristicType.CharacteristicTypeIndex.VarietyTypeIndex:
+                    case (int)CharacteristicType.CharacteristicTypeIndex.Variety:
                         result += CompareIdValues(a.NzInt("VarietyId"), (List<object>)characteristic.CharacteristicValueIds);
                         break;
-                    case (int)CharacteristicType.CharacteristicTypeIndex.HarvestDateTypeIndex:
+                    case (int)CharacteristicType.CharacteristicTypeIndex.HarvestDate:
                         result += CompareDateValues((DateTime)a["HarvestDate"], characteristic.FromDate, characteristic.ToDate);
                         break;
-                    case (int)CharacteristicType.CharacteristicTypeIndex.GradedDateTypeIndex:
+                    case (int)CharacteristicType.CharacteristicTypeIndex.PackDate:
                         result += CompareDateValues((DateTime)a["PackedOnDate"], characteristic.FromDate, characteristic.ToDate);
                         break;
-                    case (int)CharacteristicType.CharacteristicTypeIndex.PackSizeTypeIndex:
+                    case (int)CharacteristicType.CharacteristicTypeIndex.ProductSize:
                         result += CompareIdValues(a.NzInt("ProductSizeId"), (List<object>)characteristic.CharacteristicValueIds);
                         break;
-                    case (int)CharacteristicType.CharacteristicTypeIndex.ProduceTypeTypeIndex:
+                    case (int)CharacteristicType.CharacteristicTypeIndex.Produce:
                         result += CompareIdValues(a.NzInt("ProduceId"), (List<object>)characteristic.CharacteristicValueIds);
                         break;
-                    case (int)CharacteristicType.CharacteristicTypeIndex.ItemBrandTypeIndex:
+                    case (int)CharacteristicType.CharacteristicTypeIndex.ItemBrand:
                         result += CompareIdValues(a.NzInt("ItemBrandId"), (List<object>)characteristic.CharacteristicValueIds);
                         break;
-                    case (int)CharacteristicType.CharacteristicTypeIndex.LabelTypeIndex:
+                    case (int)CharacteristicType.CharacteristicTypeIndex.FruitLabel:
                         result += CompareIdValues(a.NzInt("FruitLabelId"), (List<object>)characteristic.CharacteristicValueIds);
                         break;
-                    case (int)CharacteristicType.CharacteristicTypeIndex.HandlingUnitTypeIndex:
+                    case (int)CharacteristicType.CharacteristicTypeIndex.HandlingUnit:
                         result += CompareIdValues(a.NzInt("HandlingUnitId"), (List<object>)characteristic.CharacteristicValueIds);
                         break;
-                    case (int)CharacteristicType.CharacteristicTypeIndex.PackrunTypeIndex:
+                    case (int)CharacteristicType.CharacteristicTypeIndex.Packrun:
                         result += CompareIdValues(a.NzInt("PackrunId"), (List<object>)characteristic.CharacteristicValueIds) + CompareIdValues(a.NzInt("TippedPackrunId"), (List<object>)characteristic.CharacteristicValueIds);
                         break;
-                    case (int)CharacteristicType.CharacteristicTypeIndex.FarmTypeIndex:
+                    case (int)CharacteristicType.CharacteristicTypeIndex.Supplier:
                         result += CompareIdValues(a.NzInt("SupplierId"), (List<object>)characteristic.CharacteristicValueIds);
                         break;
-                    case (int)CharacteristicType.CharacteristicTypeIndex.ProductGroupTypeIndex:
+                    case (int)CharacteristicType.CharacteristicTypeIndex.ProductGroup:
                         result += CompareIdValues(a.NzInt("ProductGroupId"), (List<object>)characteristic.CharacteristicValueIds);
                         break;
-                    case (int)CharacteristicType.CharacteristicTypeIndex.SeasonTypeIndex:
+                    case (int)CharacteristicType.CharacteristicTypeIndex.Season:
                         result += CompareIdValues(a.NzInt("SeasonId"), (List<object>)characteristic.CharacteristicValueIds);
                         break;
-                    case (int)CharacteristicType.CharacteristicTypeIndex.SubVarietyTypeIndex:
+                    case (int)CharacteristicType.CharacteristicTypeIndex.SubVariety:
                         result += CompareIdValues(a.NzInt("SubVarietyId"), (List<object>)characteristic.CharacteristicValueIds);
                         break;
-                    case (int)CharacteristicType.CharacteristicTypeIndex.CustomerGroupTypeIndex:
+                    case (int)CharacteristicType.CharacteristicTypeIndex.CustomerGroup:
                         result += CompareIdValues(a.NzInt("CustomerGroupID"), (List<object>)characteristic.CharacteristicValueIds);
                         break;
-                    case (int)CharacteristicType.CharacteristicTypeIndex.CustomerTypeIndex:
+                    case (int)CharacteristicType.CharacteristicTypeIndex.Customer:
                         result += CompareIdValues(a.NzInt("CustomerID"), (List<object>)characteristic.CharacteristicValueIds);
                         break;
-                    case (int)CharacteristicType.CharacteristicTypeIndex.DespatchDateTypeIndex:
+                    case (int)CharacteristicType.CharacteristicTypeIndex.DespatchDate:
                         result += CompareDateValues((DateTime)a["DespatchDate"], characteristic.FromDate, characteristic.ToDate);
                         break;
-                    case (int)CharacteristicType.CharacteristicTypeIndex.OrderDateTypeIndex:
+                    case (int)CharacteristicType.CharacteristicTypeIndex.OrderDate:
                         result += CompareDateValues((DateTime)a["OrderDate"], characteristic.FromDate, characteristic.ToDate);
                         break;
-                    case (int)CharacteristicType.CharacteristicTypeIndex.HandlingUnitTypeTypeIndex:
+                    case (int)CharacteristicType.CharacteristicTypeIndex.HandlingUnitType:
                         result += CompareIdValues(a.NzInt("HandlingUnitTypeId"), (List<object>)characteristic.CharacteristicValueIds);
                         break;
                 }
@@ -127,28 +127,28 @@ namespace DorleZa.ApplicationLogic.Costs
             // CharacteristicParentId
             switch (characteristicParentId)
             {
-                case CharacteristicParent.CharacteristicParentIndex.CreditNoteIndex:
+                case CharacteristicParent.CharacteristicParentIndex.Credit:
                     mappings = CharacteristicMapping.FetchList(new CreditNoteOperationalCost(sysArgs, dbTrans), operationalCostId);
                     break;
-                case CharacteristicParent.CharacteristicParentIndex.DebitNoteIndex:
+                case CharacteristicParent.CharacteristicParentIndex.Debit:
                     mappings = CharacteristicMapping.FetchList(new DebitNoteOperationalCost(sysArgs, dbTrans), operationalCostId);
                     break;
-                case CharacteristicParent.CharacteristicParentIndex.DespatchIndex:
+                case CharacteristicParent.CharacteristicParentIndex.Despatch:
                     mappings = CharacteristicMapping.FetchList(new DespatchSundryCost(sysArgs, dbTrans), operationalCostId);
                     break;
-                case CharacteristicParent.CharacteristicParentIndex.PackrunIndex:
+                case CharacteristicParent.CharacteristicParentIndex.Packrun:
                     mappings = CharacteristicMapping.FetchList(new PackrunOperationalCost(sysArgs, dbTrans), operationalCostId);
                     break;
-                case CharacteristicParent.CharacteristicParentIndex.PurchaseOrderIndex:
+                case CharacteristicParent.CharacteristicParentIndex.PurchaseOrder:
                     mappings = CharacteristicMapping.FetchList(new PurchaseOrderSundryCost(sysArgs, dbTrans), operationalCostId);
                     break;
-                case CharacteristicParent.CharacteristicParentIndex.OperationalCostTemplateIndex:
+                case CharacteristicParent.CharacteristicParentIndex.Template:
                     mappings = CharacteristicMapping.FetchList(new OperationalCostTemplateLine(sysArgs, dbTrans), operationalCostId);
                     break;
-                case CharacteristicParent.CharacteristicParentIndex.PaymentAccountIndex2:
+                case CharacteristicParent.CharacteristicParentIndex.PaymentAccountOperationalCost:
                     mappings = CharacteristicMapping.FetchList(new PaymentAccountOperationalCost(sysArgs, dbTrans), operationalCostId);
                     break;
-                case CharacteristicParent.CharacteristicParentIndex.MasterPurchaseOrderIndex:
+                case CharacteristicParent.CharacteristicParentIndex.MasterPurchaseOrder:
                     mappings = CharacteristicMapping.FetchList(new MasterPurchaseOrderOperationalCost(sysArgs, dbTrans), operationalCostId);
                     break;
             }

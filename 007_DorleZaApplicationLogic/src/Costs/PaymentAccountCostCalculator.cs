@@ -5,9 +5,10 @@ using System.Data;
 using System.Data.Common;
 using System.Linq;
 using DorleZa.BusinessObjects;
-using DorleZa.BusinessObjects.Util;
+using static DorleZa.BusinessObjects.Util;
 using Torvovia.Core;
 using Torvovia.Interfaces;
+using Util = Torvovia.Core.Util;
 
 namespace DorleZa.ApplicationLogic.Costs
 {
@@ -25,7 +26,7 @@ namespace DorleZa.ApplicationLogic.Costs
         public static IMethodResult RecalculatePaymentAccountCosts(ISystemArguments sysArgs, DbTransaction tran, BackgroundWorker bgWorker = null)
         {
             vw_PaymentAccountCostCalculation.FilterArguments fargs = new vw_PaymentAccountCostCalculation.FilterArguments();
-            fargs.RequiresCostRecalculation("=", true);
+            fargs.set_RequiresCostRecalculation("=", true);
             return RecalculatePaymentAccountCosts(sysArgs, fargs, tran, bgWorker);
         }
 
@@ -36,7 +37,7 @@ namespace DorleZa.ApplicationLogic.Costs
                 foreach (var batch in paymentAccountIds.Distinct().InBatches(1500))
                 {
                     vw_PaymentAccountCostCalculation.FilterArguments fargs = new vw_PaymentAccountCostCalculation.FilterArguments();
-                    fargs.PaymentAccountIds("=", batch.ToList());
+                    fargs.set_PaymentAccountIds("=", batch.ToList());
                     RecalculatePaymentAccountCosts(sysArgs, fargs, tran, null).ThrowIfError();
                 }
             }
@@ -80,7 +81,7 @@ namespace DorleZa.ApplicationLogic.Costs
 
                 foreach (var grp in costWork.AsEnumerable().GroupBy(dr => dr.NzInt("PaymentAccountId")))
                 {
-                    var products = accountSoldInfo[grp.Key].Copy();
+                    var products = accountSoldInfo[grp.Key].ToList();
                     if (products.Count() == 0)
                         continue;
                     DataTable productTable = products.CopyToDataTable();
@@ -112,7 +113,7 @@ namespace DorleZa.ApplicationLogic.Costs
                                 continue;
                             DataRow newRow = bih.InitNewRow(new PalletLineStoredCost());
                             newRow["PalletLineId"] = -1;
-                            newRow["CharacteristicParentId"] = CharacteristicParent.CharacteristicParentIndex.DespatchProduct;
+                            newRow["CharacteristicParentId"] = CharacteristicParent.CharacteristicParentIndex.PaymentAccountOperationalCost;
                             newRow["Quantity"] = item.Value;
                             newRow["Rate"] = rate;
                             newRow["UniqueParentId"] = paymentAccountId;
@@ -149,7 +150,7 @@ namespace DorleZa.ApplicationLogic.Costs
             try
             {
                 string sql = $@"
-                    DELETE FROM PalletLineStoredCost WHERE CharacteristicParentId = {(int)CharacteristicParent.CharacteristicParentIndex.DespatchProduct} AND NOT EXISTS (SELECT PaymentAccountOperationalCostId FROM PaymentAccountOperationalCost WHERE PaymentAccountId = UniqueParentId AND DeletedDate = '2099-12-31')";
+                    DELETE FROM PalletLineStoredCost WHERE CharacteristicParentId = {(int)CharacteristicParent.CharacteristicParentIndex.PaymentAccountOperationalCost} AND NOT EXISTS (SELECT PaymentAccountOperationalCostId FROM PaymentAccountOperationalCost WHERE PaymentAccountId = UniqueParentId AND DeletedDate = '2099-12-31')";
                 using (System.Data.Common.DbCommand cmd = Data.CreateCommand(_sysArgs, _dbTrans, new FilterArguments(), sql, "", "", ""))
                 {
                     cmd.CommandTimeout = 600;
@@ -161,7 +162,7 @@ namespace DorleZa.ApplicationLogic.Costs
                 foreach (var batch in despatchProductSummaryIds.Distinct().InBatches(1500))
                 {
                     PalletLineStoredCost.FilterArguments fargs = new PalletLineStoredCost.FilterArguments();
-                    fargs.DespatchProductSummaryIds("=", batch.ToList());
+                    fargs.set_DespatchProductSummaryIds("=", batch.ToList());
                     palletLineStoredCost.DeleteRecordsByFilterArguments(fargs, false, true).ThrowIfError();
                 }
             }
@@ -214,7 +215,7 @@ namespace DorleZa.ApplicationLogic.Costs
             foreach (var batch in paymentAccountIds.Distinct().InBatches(1000))
             {
                 PaymentAccountOperationalCost.FilterArguments args = new PaymentAccountOperationalCost.FilterArguments();
-                args.PaymentAccountIds("=", batch.ToList());
+                args.set_PaymentAccountIds("=", batch.ToList());
 
                 string sql = $@"
                     SELECT

@@ -1,5 +1,5 @@
 using DorleZa.BusinessObjects;
-using DorleZa.BusinessObjects.Util;
+using static DorleZa.BusinessObjects.Util;
 using Torvovia.Core;
 using Torvovia.Interfaces;
 using System;
@@ -122,7 +122,7 @@ namespace DorleZa.ApplicationLogic.Costs
             {
 
                 PurchaseOrderLine.FilterArguments fargs = new PurchaseOrderLine.FilterArguments();
-                fargs.PurchaseOrderId("=", purchaseOrderId);
+                fargs.set_PurchaseOrderId("=", purchaseOrderId);
 
                 var factory = new PurchaseOrderLine(_sysArgs, _dbTrans);
 

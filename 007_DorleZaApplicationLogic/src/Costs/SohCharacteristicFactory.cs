@@ -18,12 +18,12 @@ namespace DorleZa.ApplicationLogic.Costs
         {
             string charName = ((CharacteristicTypeIndex)poolCharId).ToString();
 
-            if ((int)CharacteristicTypeIndex.Marketer == poolCharId)
+            if ((int)CharacteristicTypeIndex.GrowerMarketer == poolCharId)
             {
                 charName = "Marketer";
             }
             
-            if ((int)CharacteristicTypeIndex.Marketer == poolCharId)
+            if ((int)CharacteristicTypeIndex.GrowerMarketer == poolCharId)
             {
                 return new Marketer(sysargs);
             }

@@ -26,9 +26,9 @@ namespace DorleZa.ApplicationLogic.Despatching
                 if (address.OpenRecord(entityAddressId).IsSuccessful)
                 {
                     var fargs = new FreightTimes.FilterArguments();
-                    fargs.DeliveryRegionId = address.DestinationRegionId;
-                    fargs.FacilityId = facilityId;
-                    fargs.TransportCompanyId = addressTransportCompanyId;
+                    fargs.set_DeliveryRegionId("=", address.DestinationRegionId);
+                    fargs.set_FacilityId("=", facilityId);
+                    fargs.set_TransportCompanyId("=", addressTransportCompanyId);
 
                     var freightTimes = new FreightTimes(_sysArgs, _dbTrans);
                     if (freightTimes.OpenRecordByFilterArguments(fargs).IsSuccessful)
@@ -43,8 +43,8 @@ namespace DorleZa.ApplicationLogic.Despatching
             {
                 var deliveryDaysToRegion = new DeliveryDaysToRegion(_sysArgs, _dbTrans);
                 var fargs = new DeliveryDaysToRegion.FilterArguments();
-                fargs.SourceFacilityId = facilityId;
-                fargs.RegionId = regionId;
+                fargs.set_SourceFacilityId("=", facilityId);
+                fargs.set_RegionId("=", regionId);
                 if (deliveryDaysToRegion.OpenRecordByFilterArguments(fargs).IsSuccessful)
                 {
                     return requiredDate.AddDays(deliveryDaysToRegion.DeliveryDays * -1);

@@ -37,8 +37,8 @@ namespace DorleZa.ApplicationLogic.Despatching
             {
                 var filters = new Despatch.FilterArguments();
                 filters.Clear();
-                filters.OrderId = ordergroup.Key.OrderId;
-                filters.SourceFacilityId = ordergroup.Key.FacilityId;
+                filters.set_OrderId("=", ordergroup.Key.OrderId);
+                filters.set_SourceFacilityId("=", ordergroup.Key.FacilityId);
                 var despatch = new Despatch(_sysArgs, _dbTrans);
                 if (!despatch.RecordExists(filters)) // Create the despatch
                 {
@@ -56,7 +56,7 @@ namespace DorleZa.ApplicationLogic.Despatching
         public IMethodResult RemoveUnusedDespatches(int orderId)
         {
             var filters = new Despatch.FilterArguments();
-            filters.OrderId = orderId;
+            filters.set_OrderId("=", orderId);
             var ids = Despatch.FetchUnusedDespatches(_sysArgs, _dbTrans, filters);
             foreach (var id in ids)
             {
@@ -122,7 +122,7 @@ namespace DorleZa.ApplicationLogic.Despatching
         private DataTable FetchOrderLines(int orderId)
         {
             var ordLinefilters = new OrderLine.FilterArguments();
-            ordLinefilters.OrderId = orderId;
+            ordLinefilters.set_OrderId("=", orderId);
             string[] columns = new string[] { "OrderID", "FacilityId" };
             var ordLines = new OrderLine(_sysArgs, _dbTrans);
             var orderLinesDt = (DataTable)ordLines.FetchListWithProperties(ordLinefilters, columns);
@@ -138,7 +138,7 @@ namespace DorleZa.ApplicationLogic.Despatching
             foreach (var batch in orderLineIds.InBatches(1000))
             {
                 var ordLinefilters = new OrderLine.FilterArguments();
-                ordLinefilters.Ids = batch.ToList();
+                ordLinefilters.set_Ids("=", batch.ToList());
 
                 string[] columns = new string[] { "OrderID", "FacilityId" };
                 var ordLines = new OrderLine(_sysArgs, _dbTrans);

@@ -6,6 +6,7 @@ using System.Linq;
 using DorleZa.BusinessObjects;
 using Torvovia.Core;
 using Torvovia.Interfaces;
+using Util = DorleZa.BusinessObjects.Util;
 
 namespace DorleZa.ApplicationLogic.Invoices
 {
@@ -66,8 +67,8 @@ namespace DorleZa.ApplicationLogic.Invoices
             foreach (var batch in invoiceIds.InBatches(500))
             {
                 var filterArgs = new vw_EmailInvoices.FilterArguments();
-                filterArgs.TypeId("=", (int)typeId);
-                filterArgs.Ids("=", batch.ToList());
+                filterArgs.set_TypeId("=", (int)typeId);
+                filterArgs.set_Ids("=", batch.ToList());
                 if (Registry.AppReg(_sysArgs, _dbTrans).UsePrimaryDespatch)
                 {
                     emailInfo.Merge(new vw_EmailInvoices(_sysArgs, _dbTrans).ListAsDataTablePrimaryDespatch(filterArgs));
@@ -86,12 +87,12 @@ namespace DorleZa.ApplicationLogic.Invoices
             {
                 var filterArgs = new EmailBacklog.FilterArguments();
 
-                filterArgs.ReportTypeId("=", (int)get_InvoiceType(invoiceTypeId));
-                filterArgs.EmailBacklogStatus("=", (int)EmailBacklog.EmailBacklogStatusIndex.Unsent);
+                filterArgs.set_ReportTypeId("=", (int)get_InvoiceType(invoiceTypeId));
+                filterArgs.set_EmailBacklogStatus("=", (int)EmailBacklog.Status.Pending);
 
                 foreach (var batch in invoiceIds.InBatches(500))
                 {
-                    filterArgs.ReportIds("=", batch.ToList());
+                    filterArgs.set_ReportIds("=", batch.ToList());
                     var emailBo = new EmailBacklog(this._sysArgs);
                     emailBo.BulkDeleteRecordsByFilterArguments(filterArgs, true)
                         .ThrowIfError();

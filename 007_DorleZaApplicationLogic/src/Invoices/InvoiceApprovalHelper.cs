@@ -6,9 +6,7 @@ using System.Data;
 using System.Data.Common;
 using System.Linq;
 using Dapper;
-using DorleZa.ApplicationLogic.Models.ColumnInfo;
 using DorleZa.BusinessObjects;
-using DorleZa.Interfaces.Notifications;
 using DorleZa.Models.Notifications;
 using Torvovia.Core;
 using Torvovia.Interfaces;
@@ -93,12 +91,12 @@ namespace DorleZa.ApplicationLogic.Invoices
             try
             {
                 var fargs = new InvoiceApproval.FilterArguments();
-                fargs.InvoiceTypeId = invoiceTypeId;
+                fargs.set_InvoiceTypeId("=", (int)invoiceTypeId);
 
                 //Avoid SQL error "Cannot have more than 2100 parameters"
                 foreach (var batch in invoiceIds.InBatches(1000))
                 {
-                    fargs.InvoiceIds = batch.ToList();
+                    fargs.set_InvoiceIds("=", batch.ToList());
 
                     new InvoiceApproval(_sysArgs, _dbTrans).BulkDeleteRecordsByFilterArguments(fargs).ThrowIfError();
                 }
@@ -122,7 +120,7 @@ namespace DorleZa.ApplicationLogic.Invoices
             var configuration = new InvoiceConfiguration(_sysArgs, _dbTrans);
 
             var fargs = new InvoiceConfiguration.FilterArguments();
-            fargs.InvoiceTypeId = invoiceTypeId;
+            fargs.set_InvoiceTypeId("=", (int)invoiceTypeId);
 
             configuration.OpenRecordByFilterArguments(fargs);
 
@@ -147,11 +145,11 @@ namespace DorleZa.ApplicationLogic.Invoices
             foreach (var batch in invoiceIds.InBatches(800))
             {
                 var fargs = new InvoiceApproval.FilterArguments();
-                fargs.InvoiceTypeId = invoiceTypeId;
-                fargs.InvoiceIds = batch.ToList();
+                fargs.set_InvoiceTypeId("=", (int)invoiceTypeId);
+                fargs.set_InvoiceIds("=", batch.ToList());
 
                 dtInvoiceApprovals.Merge(
-                    invoiceApproval.FetchListWithProperties(fargs, new[] {"InvoiceId"}));
+                    (DataTable)invoiceApproval.FetchListWithProperties(fargs, new[] {"InvoiceId"}));
             }
 
             return dtInvoiceApprovals.AsEnumerable().Select(dr => dr.NzInt("InvoiceId")).Distinct().ToList();
@@ -160,7 +158,7 @@ namespace DorleZa.ApplicationLogic.Invoices
         public bool CheckAllInvoicesApproved(InvoiceType.InvoiceTypeIndex invoiceTypeId, List<int> invoiceIds)
         {
             var configFargs = new InvoiceConfiguration.FilterArguments();
-            configFargs.InvoiceTypeId = invoiceTypeId;
+            configFargs.set_InvoiceTypeId("=", (int)invoiceTypeId);
             if (!new InvoiceConfiguration(_sysArgs, _dbTrans).RecordExists(configFargs))
             {
                 return false;
@@ -168,16 +166,16 @@ namespace DorleZa.ApplicationLogic.Invoices
 
             var invoiceApproval = new InvoiceApproval(_sysArgs, _dbTrans);
             var fargs = new InvoiceApproval.FilterArguments();
-            fargs.InvoiceTypeId = invoiceTypeId;
+            fargs.set_InvoiceTypeId("=", (int)invoiceTypeId);
 
             var countApproved = 0;
 
             //Case 178492: avoid SQL error "Cannot have more than 2100 parameters"
             foreach (var batch in invoiceIds.InBatches(800))
             {
-                fargs.InvoiceIds = batch.ToList();
+                fargs.set_InvoiceIds("=", batch.ToList());
 
-                var dtInvoiceApprovals = invoiceApproval.FetchListWithProperties(fargs);
+                var dtInvoiceApprovals = (DataTable)invoiceApproval.FetchListWithProperties(fargs);
 
                 countApproved += dtInvoiceApprovals.AsEnumerable().Count();
             }
@@ -189,7 +187,7 @@ namespace DorleZa.ApplicationLogic.Invoices
         {
             //Ignore if approval not used with this invoice type
             var configFargs = new InvoiceConfiguration.FilterArguments();
-            configFargs.InvoiceTypeId = invoiceTypeId;
+            configFargs.set_InvoiceTypeId("=", (int)invoiceTypeId);
             if (!new InvoiceConfiguration(_sysArgs, _dbTrans).RecordExists(configFargs))
             {
                 return true;
@@ -197,8 +195,8 @@ namespace DorleZa.ApplicationLogic.Invoices
 
             var invoiceApproval = new InvoiceApproval(_sysArgs, _dbTrans);
             var fargs = new InvoiceApproval.FilterArguments();
-            fargs.InvoiceTypeId = invoiceTypeId;
-            fargs.InvoiceId = invoiceId;
+            fargs.set_InvoiceTypeId("=", (int)invoiceTypeId);
+            fargs.set_InvoiceId("=", invoiceId);
 
             return invoiceApproval.RecordExists(fargs);
         }

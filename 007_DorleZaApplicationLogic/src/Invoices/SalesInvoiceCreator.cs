@@ -10,7 +10,6 @@ using System.Linq;
 using DorleZa.ApplicationLogic.Invoices;
 using DorleZa.ApplicationLogic.Structures;
 using DorleZa.BusinessObjects;
-using DorleZa.Interfaces.Notifications;
 using Torvovia.Core;
 using Torvovia.Interfaces;
 
@@ -110,7 +109,7 @@ namespace DorleZa.ApplicationLogic.Invoices
                 return false;
             }
 
-            if (despatch.DespatchStatusId == (int) DespatchMode.DespatchStatusIndex.Invalid)
+            if (despatch.DespatchStatusId == (int) DespatchStatus.DespatchStatusIndex.Invalid)
             {
                 errmsg = "Cannot finalise despatch. Despatch is Invalid.";
                 return false;
@@ -133,7 +132,7 @@ namespace DorleZa.ApplicationLogic.Invoices
 
             var sinv = new SalesInvoice(_sysArgs, _dbTrans);
 
-            results = sinv.OpenRecordByDespatchIdDeletedDate(nDespatchId);
+            results = sinv.OpenRecordByDespatchIdDeletedDate(nDespatchId, Constants.EmptyDateValue);
             if (results.Result == IMethodResult.MethodResultStatus.Ok)
             {
                 sinv.EnforceDelete = true;
@@ -279,9 +278,9 @@ namespace DorleZa.ApplicationLogic.Invoices
             {
                 var invApprovalHelper = new InvoiceApprovalHelper(_sysArgs, _dbTrans);
 
-                if (invApprovalHelper.IsApproveByFinalisationAllowed(InvoiceType.InvoiceTypeIndex.Sales))
+                if (invApprovalHelper.IsApproveByFinalisationAllowed(InvoiceType.InvoiceTypeIndex.SalesInvoice))
                 {
-                    invApprovalHelper.ApproveInvoices(InvoiceType.InvoiceTypeIndex.Sales, new List<int> {salesInvoiceId})
+                    invApprovalHelper.ApproveInvoices(InvoiceType.InvoiceTypeIndex.SalesInvoice, new List<int> {salesInvoiceId})
                                      .ThrowIfError();
 
                     ApprovedSaleInvoiceIds.Add(salesInvoiceId);

@@ -7,6 +7,7 @@ using DorleZa.BusinessObjects;
 using DorleZa.BusinessObjects.Extensions;
 using Torvovia.Core;
 using Torvovia.Interfaces;
+using Util = DorleZa.BusinessObjects.Util;
 
 namespace DorleZa.ApplicationLogic.MobileOrdering
 {
@@ -41,15 +42,15 @@ namespace DorleZa.ApplicationLogic.MobileOrdering
             ";
 
             var filters = new CustomerMobileProduct.FilterArguments();
-            filters.ProductId = (">", 0);
+            filters.set_ProductId(">", 0);
 
             if (customerId > 0)
             {
-                filters.CustomerId = ("=", customerId);
+                filters.set_CustomerId("=", customerId);
             }
 
             var customerFilters = new Customer.FilterArguments();
-            customerFilters.EnableMobileOrders = ("=", true);
+            customerFilters.set_EnableMobileOrders("=", true);
             filters.FilterParameters.AddRange(customerFilters.FilterParameters);
             using (var cmd = Data.CreateCommand(sysArgs, dbTrans, filters, sql, Data.CreateWhereFromArrayList(filters)))
             {
@@ -99,10 +100,10 @@ namespace DorleZa.ApplicationLogic.MobileOrdering
         {
             var args = new CustomerMobileProductAttribute.FilterArguments();
             var cargs = new Customer.FilterArguments();
-            cargs.EnableMobileOrders = ("=", true);
+            cargs.set_EnableMobileOrders("=", true);
             if (customerId > 0)
             {
-                cargs.Id = ("=", customerId);
+                cargs.set_Id("=", customerId);
             }
 
             args.MergeFilterArgs(cargs);
@@ -124,52 +125,52 @@ namespace DorleZa.ApplicationLogic.MobileOrdering
             mpa.PopulatePropertiesFromDataRow(row);
             if (((List<object>) mpa.ProduceIds).Count > 0)
             {
-                bofilters.ProduceIds = ("=", AsListOfInt((List<object>) mpa.ProduceIds));
+                bofilters.set_ProduceIds("=", AsListOfInt((List<object>) mpa.ProduceIds));
             }
 
             if (((List<object>) mpa.VarietyIds).Count > 0)
             {
-                bofilters.VarietyIds = ("=", AsListOfInt((List<object>) mpa.VarietyIds));
+                bofilters.set_VarietyIds("=", AsListOfInt((List<object>) mpa.VarietyIds));
             }
 
             if (((List<object>) mpa.ProductColourIds).Count > 0)
             {
-                bofilters.ProductColourIds = ("=", AsListOfInt((List<object>) mpa.ProductColourIds));
+                bofilters.set_ProductColourIds("=", AsListOfInt((List<object>) mpa.ProductColourIds));
             }
 
             if (((List<object>) mpa.GradeIds).Count > 0)
             {
-                bofilters.GradeIds = ("=", AsListOfInt((List<object>) mpa.GradeIds));
+                bofilters.set_GradeIds("=", AsListOfInt((List<object>) mpa.GradeIds));
             }
 
             if (((List<object>) mpa.ProductSizeIds).Count > 0)
             {
-                bofilters.ProductSizeIds = ("=", AsListOfInt((List<object>) mpa.ProductSizeIds));
+                bofilters.set_ProductSizeIds("=", AsListOfInt((List<object>) mpa.ProductSizeIds));
             }
 
             if (((List<object>) mpa.HandlingUnitIds).Count > 0)
             {
-                bofilters.HandlingUnitIds = ("=", AsListOfInt((List<object>) mpa.HandlingUnitIds));
+                bofilters.set_HandlingUnitIds("=", AsListOfInt((List<object>) mpa.HandlingUnitIds));
             }
 
             if (((List<object>) mpa.PackTypeIds).Count > 0)
             {
-                bofilters.PackTypeIds = ("=", AsListOfInt((List<object>) mpa.PackTypeIds));
+                bofilters.set_PackTypeIds("=", AsListOfInt((List<object>) mpa.PackTypeIds));
             }
 
             if (((List<object>) mpa.BrandIDs).Count > 0)
             {
-                bofilters.BrandIds = ("=", AsListOfInt((List<object>) mpa.BrandIDs));
+                bofilters.set_BrandIds("=", AsListOfInt((List<object>) mpa.BrandIDs));
             }
 
             if (((List<object>) mpa.ItemBrandIds).Count > 0)
             {
-                bofilters.ItemBrandIds = ("=", AsListOfInt((List<object>) mpa.ItemBrandIds));
+                bofilters.set_ItemBrandIds("=", AsListOfInt((List<object>) mpa.ItemBrandIds));
             }
 
             if (((List<object>) mpa.FruitLabelIds).Count > 0)
             {
-                bofilters.FruitLabelIds = ("=", AsListOfInt((List<object>) mpa.FruitLabelIds));
+                bofilters.set_FruitLabelIds("=", AsListOfInt((List<object>) mpa.FruitLabelIds));
             }
 
             return bofilters;
@@ -190,8 +191,8 @@ namespace DorleZa.ApplicationLogic.MobileOrdering
             var priceTable = FetchCustomerProductPricing(sysArgs, dbTrans);
             var keyFields = new[]
             {
-                CustomerProductPricing.Properties.CustomerId,
-                CustomerProductPricing.Properties.ProductId
+                CustomerProductPricing.FieldNames.CustomerId,
+                CustomerProductPricing.FieldNames.ProductId
             };
 
             var lookup = priceTable.AsEnumerable().ToLookup(dr => Util.GroupData(dr, keyFields));
@@ -204,7 +205,7 @@ namespace DorleZa.ApplicationLogic.MobileOrdering
 
                 if (row != null)
                 {
-                    result.DefaultPrice = row.NzDec(CustomerProductPricing.Properties.Price);
+                    result.DefaultPrice = row.NzDec(CustomerProductPricing.FieldNames.Price);
                 }
             }
         }
@@ -217,12 +218,12 @@ namespace DorleZa.ApplicationLogic.MobileOrdering
             foreach (var batch in priceCommonPeriods.InBatches(500))
             {
                 var filters = new CustomerProductPricing.FilterArguments();
-                filters.CustomerPricingPeriodIds = ("=", batch.ToList());
+                filters.set_CustomerPricingPeriodIds("=", batch.ToList());
                 var properties = new List<string>
                 {
-                    CustomerProductPricing.Properties.CustomerId,
-                    CustomerProductPricing.Properties.ProductId,
-                    CustomerProductPricing.Properties.Price
+                    CustomerProductPricing.FieldNames.CustomerId,
+                    CustomerProductPricing.FieldNames.ProductId,
+                    CustomerProductPricing.FieldNames.Price
                 };
 
                 var batchTable = (DataTable) new CustomerProductPricing(sysArgs, dbTrans).FetchListWithProperties(
@@ -236,10 +237,10 @@ namespace DorleZa.ApplicationLogic.MobileOrdering
         public static List<int> FetchCurrentPricingPeriods(ISystemArguments sysArgs, DbTransaction dbTrans)
         {
             var filters = new CustomerPricingPeriod.FilterArguments();
-            filters.EndDate = (">", DateTime.Now);
+            filters.set_EndDate(">", DateTime.Now);
             var dt = ((DataTable) new CustomerPricingPeriod(sysArgs, dbTrans).FetchListWithProperties(filters));
             return (dt.AsEnumerable().Select(dr =>
-                    dr.NzInt(CustomerPricingPeriod.Properties.CustomerPricingPeriodId))
+                    dr.NzInt(CustomerPricingPeriod.FieldNames.CustomerPricingPeriodId))
                 .Distinct()
             ).ToList();
         }

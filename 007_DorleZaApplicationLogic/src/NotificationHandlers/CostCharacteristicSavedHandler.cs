@@ -5,6 +5,7 @@ using DorleZa.Interfaces;
 using DorleZa.Models.Notifications;
 using Torvovia.Core;
 using Torvovia.Interfaces;
+using static DorleZa.BusinessObjects.CharacteristicParent;
 
 namespace DorleZa.ApplicationLogic.NotificationHandlers
 {
@@ -14,7 +15,7 @@ namespace DorleZa.ApplicationLogic.NotificationHandlers
         {
             var characteristicParentId = (CharacteristicParentIndex) notification.CharacteristicParentId;
 
-            if (characteristicParentId == CharacteristicParentIndex.None || characteristicParentId == CharacteristicParentIndex.Pack ||
+            if (characteristicParentId == CharacteristicParentIndex.Undefined || characteristicParentId == CharacteristicParentIndex.Pack ||
                 characteristicParentId == CharacteristicParentIndex.PurchaseOrderHeader)
             {
                 return new MethodResult();

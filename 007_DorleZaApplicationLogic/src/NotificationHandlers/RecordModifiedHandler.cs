@@ -17,7 +17,7 @@ namespace DorleZa.ApplicationLogic.NotificationHandlers
             if (purchaseOrderSundryCost != null)
             {
                 return new PurchaseOrderProductCostCalculator(purchaseOrderSundryCost.SysArgs, purchaseOrderSundryCost.DbTransaction)
-                    .CreateRecordsForPurchaseOrderSundryCost(new List<int>() { purchaseOrderSundryCost.ID });
+                    .CreateRecordsForPurchaseOrderSundryCost(new List<int>() { (int)purchaseOrderSundryCost.ID });
             }
 
             var packrun = notification.Object as Packrun;
@@ -31,11 +31,11 @@ namespace DorleZa.ApplicationLogic.NotificationHandlers
                 }
 
                 // Only update costs for Completed packruns
-                if (packrun.PackrunStatusId == (int)PackrunStatusIndex.Completed)
+                if (packrun.PackrunStatusId == (int)PackrunStatus.PackrunStatusIndex.Completed)
                 {
                     var calculator = new OperationalCostCalculator(packrun.SysArgs, packrun.DbTransaction);
             
-                    return calculator.RecalculatePackrunOperationalCostsByPackrunIds(new List<int>() { packrun.ID });
+                    return calculator.RecalculatePackrunOperationalCostsByPackrunIds(new List<int>() { (int)packrun.ID });
                 }
             }
             

@@ -64,7 +64,7 @@ namespace DorleZa.ApplicationLogic.Payments
                     foreach (var batch in updateRecords[paymentAccountId].Distinct().InBatches(500))
                     {
                         var filterArgs = new Pack.FilterArguments();
-                        filterArgs.Ids("=", batch.ToList());
+                        filterArgs.set_Ids("=", batch.ToList());
 
                         var packBo = new Pack(sysArgs, dbTrans);
                         packBo.BulkUpdateFields(filterArgs, true, updateField)
@@ -134,7 +134,7 @@ namespace DorleZa.ApplicationLogic.Payments
             ";
 
             var filterArgs = new InwardsReceiptPack.FilterArguments();
-            filterArgs.InwardsReceiptIds("=", inwardsReceiptIds);
+            filterArgs.set_InwardsReceiptIds("=", inwardsReceiptIds);
             filterArgs.MergeFilterParameters((new Pack.FilterArguments()).FilterParameters);
 
             using (var command = Data.CreateCommand(sysArgs, trans, filterArgs, sql, Data.CreateWhereFromArrayList(filterArgs), string.Empty, groupBy))
@@ -174,7 +174,7 @@ namespace DorleZa.ApplicationLogic.Payments
             foreach (var batch in packIds.InBatches(1500))
             {
                 var filterArgs = new Pack.FilterArguments();
-                filterArgs.Ids("=", batch.ToList());
+                filterArgs.set_Ids("=", batch.ToList());
 
                 using (var command = Data.CreateCommand(sysArgs, trans, filterArgs, sql, Data.CreateWhereFromArrayList(filterArgs), string.Empty, groupBy))
                 {

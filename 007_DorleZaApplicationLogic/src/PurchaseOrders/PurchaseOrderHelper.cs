@@ -3,6 +3,7 @@ using System.Data;
 using System.Data.Common;
 using System.Linq;
 using DorleZa.BusinessObjects;
+using DorleZa.BusinessObjects.RadQueryBuilder;
 using DorleZa.ApplicationLogic.Costs;
 using Torvovia.Core;
 using Torvovia.Interfaces;
@@ -102,18 +103,18 @@ namespace DorleZa.ApplicationLogic.PurchaseOrders
         {
             var popg = new PurchaseOrderPaymentGroup(sysArgs, tran);
             var filters = new PurchaseOrderPaymentGroup.FilterArguments();
-            filters.StartDate = ("<=", receiptedDate);
-            filters.EndDate = (">", receiptedDate);
+            filters.set_StartDate("<=", receiptedDate);
+            filters.set_EndDate(">", receiptedDate);
 
             var answer = (RadQueryBuilderUtils.BuildQuery(popg)
-                    .Select(
-                        PurchaseOrderPaymentGroup.Properties.PurchaseOrderPaymentGroupId,
-                        PurchaseOrderPaymentGroup.Properties.StartDate,
-                        PurchaseOrderPaymentGroup.Properties.EndDate)
+                    .Select<PurchaseOrderPaymentGroup>(
+                        PurchaseOrderPaymentGroup.FieldNames.PurchaseOrderPaymentGroupId,
+                        PurchaseOrderPaymentGroup.FieldNames.StartDate,
+                        PurchaseOrderPaymentGroup.FieldNames.EndDate)
                     .Execute(filters)
                     .AsEnumerable()
                     .Select(dr =>
-                        dr.NzInt(PurchaseOrderPaymentGroup.Properties.PurchaseOrderPaymentGroupId)))
+                        dr.NzInt(PurchaseOrderPaymentGroup.FieldNames.PurchaseOrderPaymentGroupId)))
                 .FirstOrDefault();
             return answer;
         }
@@ -128,17 +129,17 @@ namespace DorleZa.ApplicationLogic.PurchaseOrders
 
             var pog = new PurchaseOrderGroup(sysArgs, tran);
             var filters = new PurchaseOrderGroup.FilterArguments();
-            filters.PurchaseOrderPaymentGroupId = ("=", purchaseOrderPaymentGroupId);
-            filters.SupplierId = ("=", supplierId);
+            filters.set_PurchaseOrderPaymentGroupId("=", purchaseOrderPaymentGroupId);
+            filters.set_SupplierId("=", supplierId);
 
             var row = (RadQueryBuilderUtils.BuildQuery(pog)
-                    .Select(
-                        PurchaseOrderGroup.Properties.PurchaseOrderGroupId,
-                        PurchaseOrderGroup.Properties.Finalised)
+                    .Select<PurchaseOrderGroup>(
+                        PurchaseOrderGroup.FieldNames.PurchaseOrderGroupId,
+                        PurchaseOrderGroup.FieldNames.Finalised)
                     .Execute(filters)
                     .AsEnumerable())
                 .FirstOrDefault();
-            var pogid = row != null ? row.NzInt(PurchaseOrderGroup.Properties.PurchaseOrderGroupId) : 0;
+            var pogid = row != null ? row.NzInt(PurchaseOrderGroup.FieldNames.PurchaseOrderGroupId) : 0;
             if (pogid <= 0)
             {
                 pog.SupplierId = supplierId;
@@ -152,12 +153,12 @@ namespace DorleZa.ApplicationLogic.PurchaseOrders
             }
             else
             {
-                if (row.Nz(PurchaseOrderGroup.Properties.Finalised, true))
+                if (row.Nz(PurchaseOrderGroup.FieldNames.Finalised, true))
                 {
                     var supplier = new Supplier(sysArgs, tran);
                     var sfilters = new Supplier.FilterArguments();
-                    sfilters.Id = ("=", supplierId);
-                    supplier.OpenRecordWithProperties(sfilters, Supplier.Properties.SupplierCode);
+                    sfilters.set_Id("=", supplierId);
+                    supplier.OpenRecordWithProperties(sfilters, new[] { Supplier.FieldNames.SupplierCode });
 
                     throw new ApplicationException(
                         $"The purchase order group for supplier ({supplier.SupplierCode}) has been finalised");
@@ -191,12 +192,12 @@ namespace DorleZa.ApplicationLogic.PurchaseOrders
                     tran)
                     {EnforceDelete = true};
                 var filters = new PurchaseOrderLine.FilterArguments();
-                filters.PurchaseOrderId = ("=", purchaseOrderId);
+                filters.set_PurchaseOrderId("=", purchaseOrderId);
                 bo.DeleteRecordsByFilterArguments(filters);
             }
 
             var filter = new vw_PurchaseOrder.FilterArguments();
-            filter.InwardsReceiptId = ("=", purchaseOrder.InwardsReceiptId);
+            filter.set_InwardsReceiptId("=", purchaseOrder.InwardsReceiptId);
             var dt = new vw_PurchaseOrder(sysArgs, tran).ListAsDataTable(filter);
             foreach (DataRow row in dt.Rows)
             {
@@ -256,7 +257,7 @@ namespace DorleZa.ApplicationLogic.PurchaseOrders
             int inwardsReceiptId, DbTransaction tran = null)
         {
             var filters = new vw_PurchaseOrderPalletSummary.FilterArguments();
-            filters.InwardsReceiptId = ("=", inwardsReceiptId);
+            filters["="] = inwardsReceiptId; // InwardsReceiptId, the default member
             var bo = new vw_PurchaseOrderPalletSummary(sysArgs, tran);
             var dt = bo.ListAsDataTable(filters);
             foreach (DataRow row in dt.Rows)
@@ -281,7 +282,7 @@ namespace DorleZa.ApplicationLogic.PurchaseOrders
         {
             var bo = new vw_PurchaseOrderHandlingUnitSummary(sysArgs, tran);
             var filters = new vw_PurchaseOrderHandlingUnitSummary.FilterArguments();
-            filters.InwardsReceiptId = ("=", inwardsReceiptId);
+            filters["="] = inwardsReceiptId; // InwardsReceiptId, the default member
             var dt = bo.ListAsDataTable(filters);
             foreach (DataRow row in dt.Rows)
             {

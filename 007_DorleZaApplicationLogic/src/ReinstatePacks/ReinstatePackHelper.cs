@@ -124,7 +124,7 @@ namespace DorleZa.ApplicationLogic.ReinstatePacks
 
                     string message = string.Empty;
                     bool bOk = true;
-                    destPallet.MovePacksToPallet(destPallet.PalletNumber, packNumbers, ref message, _dbTrans, null, false, false,
+                    destPallet.MovePacksToPallet(destPallet.LookupField, packNumbers, ref message, _dbTrans, null, false, false,
                                                  DorleZaConstants.TransTypeIndex.MovePacksOnScreen, ref bOk);
 
                     if (!string.IsNullOrWhiteSpace(message))
@@ -221,7 +221,7 @@ namespace DorleZa.ApplicationLogic.ReinstatePacks
             tmpo.BulkInsertHelper.Add(transPallet);
 
             transPallet.PalletId = (int)pallet.ID;
-            transPallet.PalletNumber = pallet.PalletNumber;
+            transPallet.LookupField = pallet.LookupField;
             transPallet.PalletStatusId = pallet.PalletStatusId;
             transPallet.PalletTypeId = pallet.PalletTypeId;
             transPallet.AllowMixedMaterial = pallet.AllowMixedMaterial;
@@ -252,7 +252,7 @@ namespace DorleZa.ApplicationLogic.ReinstatePacks
 
                     transPack.AddNew();
                     transPack.PackId = packId;
-                    transPack.PackNumber = dataRow.NzStr("PackNumber");
+                    transPack.LookupField = dataRow.NzStr("PackNumber");
                     transPack.PackStatusId = dataRow.NzInt("PackStatusID");
                     transPack.ProductId = dataRow.NzInt("ProductID");
                     transPack.WriteOffValue = dataRow.NzDec("WriteOffValue");

@@ -7,9 +7,6 @@ using Torvovia.Interfaces;
 using DorleZa.Interfaces;
 using DorleZa.BusinessObjects;
 using System.Data.Common;
-using DorleZa.ApplicationLogic.OutwardRollback;
-using Torvovia.WinUI.ExceptionHandling;
-using Torvovia.WinUI.Properties;
 using DorleZa.RegistryWrappers;
 using DorleZa.ApplicationLogic.ReinstatePacks;
 using Dapper;
@@ -83,11 +80,11 @@ namespace DorleZa.ApplicationLogic.StockReturns
                     {
                         dockDoorReturn = true;
                     }
-                    else if (pack.PalletStatusId != (int)PalletStatus.PalletStatusIndex.InStore)
-                        throw new Exception("Pallet: " + pack.PalletNumber + " must be instore to return.");
+                    else if (pack.PalletStatusId != (int)PalletStatus.PalletStatusIndex.Instore)
+                        throw new Exception("Pallet: " + pack.LookupField + " must be instore to return.");
 
                     if (!((palletFacility == -1 && dockDoorReturn) || (palletFacility == receiptFacilityId)))
-                        throw new Exception("Pallet: " + pack.PalletNumber + " must be at the correct facility to be returned.");
+                        throw new Exception("Pallet: " + pack.LookupField + " must be at the correct facility to be returned.");
 
                     //Stock is returned from a partial customer load
                     if (hasMissingPacks && dockDoorReturn == false)
@@ -105,7 +102,7 @@ namespace DorleZa.ApplicationLogic.StockReturns
                         //UPDATE PALLET RECORD IN Pallet TRANS
                         var transPallet = transDetailHeader.CreateTransPallet();
                         transPallet.PalletId = (int)pack.ID;
-                        transPallet.PalletNumber = pack.PalletNumber;
+                        transPallet.LookupField = pack.LookupField;
                         transPallet.FullPalletNumber = pack.FullPalletNumber;
                         transPallet.PalletStatusId = (int)PalletStatus.PalletStatusIndex.ReturnedDockDoor;
                         transPallet.FacilityId = (int)Facility.DockdoorFacilityIndex.Dockdoor;
@@ -126,15 +123,15 @@ namespace DorleZa.ApplicationLogic.StockReturns
                                 errMsg = "Unable to open Pack record with ID " + packId.ToString() + " " + methodRes.ErrorMessage;
                                 throw new ApplicationException(errMsg);
                             }
-                            if (pack2.PackStatusId != (int)PackStatus.PackStatusIndex.InStore)
+                            if (pack2.PackStatusId != (int)PackStatus.PackStatusIndex.Instore)
                             {
-                                errMsg = "Pack: " + pack2.PackNumber + " must be instore to be returned.";
+                                errMsg = "Pack: " + pack2.LookupField + " must be instore to be returned.";
                                 throw new ApplicationException(errMsg);
                             }
                             //UPDATE PACK RECORD IN PackTrans
                             var transPack = transDetailHeaderPack.CreateTransPack();
                             transPack.PackId = (int)pack2.ID;
-                            transPack.PackNumber = pack2.PackNumber;
+                            transPack.LookupField = pack2.LookupField;
                             transPack.PackStatusId = (int)PackStatus.PackStatusIndex.Returned;
                             transPack.PalletId = pPMap.Key;
                             transPack.InwardsReceiptId = receiptId;
@@ -225,7 +222,7 @@ namespace DorleZa.ApplicationLogic.StockReturns
                 {
                     _Pallet.OpenRecordByPalletNumber(palletPack.Key);
                     packagingSummaryPalletId = (int)_Pallet.ID;
-                    if (_Pallet.PalletStatusId != (int)PalletStatus.PalletStatusIndex.InStore)
+                    if (_Pallet.PalletStatusId != (int)PalletStatus.PalletStatusIndex.Instore)
                     {
                         var pCount = palletPack.Select(x => x.NzInt("PackId")).Distinct().Count();
 
@@ -234,7 +231,7 @@ namespace DorleZa.ApplicationLogic.StockReturns
                         {
                             Pallet _newPallet = new Pallet(_sysArgs, tran);
                             var packNumbers = palletPack.Select(s => s.NzStr("PackNumber")).ToList();
-                            var allPallets = _newPallet.GetPalletPacks((int)_Pallet.ID);
+                            var allPallets = _newPallet.GetPalletPacks((int)_Pallet.ID, false);
                             var currentReturnPacks = new List<string>();
                             foreach (DataRow dr in allPallets.Rows)
                             {
@@ -251,7 +248,7 @@ namespace DorleZa.ApplicationLogic.StockReturns
                                 _newPallet.OpenRecord(newPalletId);
                                 var _myPallet = new Pallet(_sysArgs, tran);
                                 bool _HasScannedMub = false;
-                                if (!(_myPallet.MovePacksToPallet(_newPallet.PalletNumber, currentReturnPacks, ref errmsg, tran, null, false, false, DorleZaConstants.TransTypeIndex.Transfer, ref _HasScannedMub, true, true, false, true, false, false)))
+                                if (!(_myPallet.MovePacksToPallet(_newPallet.LookupField, currentReturnPacks, ref errmsg, tran, null, false, false, DorleZaConstants.TransTypeIndex.Transfer, ref _HasScannedMub, true, true, false, true, false, false)))
                                     throw new ApplicationException(errmsg);
                             }
                         }
@@ -312,7 +309,7 @@ namespace DorleZa.ApplicationLogic.StockReturns
 				TransHeader transHeader = trMan.CreateTransHeader(transHeadType, "");
 				var transPallet = transHeader.CreateTransPallet();
 				transPallet.PalletId = (int)pallet.ID;
-				transPallet.PalletNumber = pallet.PalletNumber;
+				transPallet.LookupField = pallet.LookupField;
 				transPallet.FullPalletNumber = newPalletNumber;
 				transPallet.PalletStatusId = (int)newPalletState;
                 transPallet.FacilityId = (int)Facility.DockdoorFacilityIndex.Dockdoor;
@@ -335,15 +332,15 @@ namespace DorleZa.ApplicationLogic.StockReturns
 						errMsg = "Unable to open Pack record with ID " + packId.ToString() + " " + methodRes.ErrorMessage;
 						throw new ApplicationException(errMsg);
 					}
-					if (pack.PackStatusId != (int)PackStatus.PackStatusIndex.InStore)
+					if (pack.PackStatusId != (int)PackStatus.PackStatusIndex.Instore)
 					{
-						errMsg = "Pack: " + pack.PackNumber + " must be instore to be returned.";
+						errMsg = "Pack: " + pack.LookupField + " must be instore to be returned.";
 						throw new ApplicationException(errMsg);
 					}
 
 					var transPack = transHeadPacks.CreateTransPack();
 					transPack.PackId = (int)pack.ID;
-					transPack.PackNumber = pack.PackNumber;
+					transPack.LookupField = pack.LookupField;
 					transPack.PackStatusId = (int)PackStatus.PackStatusIndex.Returned;
 					transPack.PalletId = newPalletId;
 					transPack.InwardsReceiptId = receiptId;

@@ -4,7 +4,6 @@ using System.Data;
 using System.Linq;
 using System.Linq.Expressions;
 using DorleZa.ApplicationLogic.Costs;
-using DorleZa.ApplicationLogic.ReferenceData;
 using DorleZa.BusinessObjects;
 using Torvovia.Core;
 using Torvovia.Interfaces;

@@ -30,9 +30,9 @@ namespace DorleZa.ApplicationLogic.StoredCosts
 					AND (ProcessQueue.ProcessStatusId = {2})
 			";
 
-			using (DbCommand selectCommand = Core.Data.CreateCommandIgnoreCreatingWhere(sysArgs.Db, dbTrans, null, sql))
+			using (DbCommand selectCommand = Torvovia.Core.Data.CreateCommandIgnoreCreatingWhere(sysArgs.Db, dbTrans, null, sql))
 			{
-				return Core.Data.ExecuteDataTable(sysArgs, dbTrans, selectCommand)?
+				return Torvovia.Core.Data.ExecuteDataTable(sysArgs, dbTrans, selectCommand)?
 					.AsEnumerable().Select(dr => dr.NzInt("OrderID")).ToList();
 			}
 		}
@@ -52,7 +52,7 @@ namespace DorleZa.ApplicationLogic.StoredCosts
 				sundryCostTypeFilterArgs.FilterParameters.Add(new FilterParameter("[dbo].[Despatch]", "OrderID", DbType.Int32, orderIds, "IN"));
 			}
 
-			string whereClause = Core.Data.CreateWhereFromArrayList(sundryCostTypeFilterArgs);
+			string whereClause = Torvovia.Core.Data.CreateWhereFromArrayList(sundryCostTypeFilterArgs);
 
 			string sql = $@"
 			SELECT
@@ -69,9 +69,9 @@ namespace DorleZa.ApplicationLogic.StoredCosts
 			{whereClause} AND DespatchSundryCost.DeletedDate > GETDATE()
 		";
 
-			using (DbCommand selectCommand = Core.Data.CreateCommandIgnoreCreatingWhere(sysArgs.Db, dbTrans, sundryCostTypeFilterArgs, sql))
+			using (DbCommand selectCommand = Torvovia.Core.Data.CreateCommandIgnoreCreatingWhere(sysArgs.Db, dbTrans, sundryCostTypeFilterArgs, sql))
 			{
-				return Core.Data.ExecuteDataTable(sysArgs.Db, dbTrans, selectCommand);
+				return Torvovia.Core.Data.ExecuteDataTable(sysArgs.Db, dbTrans, selectCommand);
 			}
 		}
 
@@ -102,7 +102,7 @@ namespace DorleZa.ApplicationLogic.StoredCosts
 					INNER JOIN Despatch ON DespatchPallet.DespatchId = Despatch.DespatchID
 					INNER JOIN dbo.DespatchSundryCost AS DC ON dbo.PalletLineStoredCost.UniqueParentId = DC.DespatchSundryCostId
 						AND dbo.PalletLineStoredCost.CharacteristicParentId = {1}
-				{Core.Data.CreateWhereFromArrayList(filter)} 
+				{Torvovia.Core.Data.CreateWhereFromArrayList(filter)} 
 					AND (SundryCostType.CostAnalysisTypeId = {1}) 
 				GROUP BY
 					SundryCostType.CostAnalysisTypeId,
@@ -110,9 +110,9 @@ namespace DorleZa.ApplicationLogic.StoredCosts
 					Despatch.OrderID
 				";
 
-				using (DbCommand selectCommand = Core.Data.CreateCommandIgnoreCreatingWhere(sysArgs.Db, dbTrans, filter, sql))
+				using (DbCommand selectCommand = Torvovia.Core.Data.CreateCommandIgnoreCreatingWhere(sysArgs.Db, dbTrans, filter, sql))
 				{
-					dt.Merge(Core.Data.ExecuteDataTable(sysArgs, dbTrans, selectCommand));
+					dt.Merge(Torvovia.Core.Data.ExecuteDataTable(sysArgs, dbTrans, selectCommand));
 				}
 			}
 
@@ -132,7 +132,7 @@ namespace DorleZa.ApplicationLogic.StoredCosts
 				var filter = new FilterArguments();
 				filter.FilterParameters.Add(new FilterParameter(string.Empty, "OrderID", DbType.Int32, ids.ToList(), "IN"));
 
-				string whereClause = Core.Data.CreateWhereFromArrayList(filter);
+				string whereClause = Torvovia.Core.Data.CreateWhereFromArrayList(filter);
 
 				string sql = $@"
 				WITH CTE_PalletLineToPack AS (
@@ -228,9 +228,9 @@ namespace DorleZa.ApplicationLogic.StoredCosts
 				INNER JOIN vw_PalletLineStoredCostCharacteristics vw_chars ON vw_chars.PalletLineId = tbl_NetSales.PalletLineId
 		   ";
 
-				using (DbCommand selectCommand = Core.Data.CreateCommandIgnoreCreatingWhere(sysArgs.Db, dbTrans, filter, sql))
+				using (DbCommand selectCommand = Torvovia.Core.Data.CreateCommandIgnoreCreatingWhere(sysArgs.Db, dbTrans, filter, sql))
 				{
-					dt.Merge(Core.Data.ExecuteDataTable(sysArgs, dbTrans, selectCommand));
+					dt.Merge(Torvovia.Core.Data.ExecuteDataTable(sysArgs, dbTrans, selectCommand));
 				}
 			}
 

@@ -402,7 +402,7 @@ namespace DorleZa.ApplicationLogic.StoredCosts
                     AND ProcessQueue.ProcessTypeId = {1} 
                     AND ProcessQueue.ProcessStatusId = {2} 
                     AND ProcessQueue.ParentId = PalletLine.PalletLineId
-            ) ", (int)CharacteristicType.Fruit, (int)ProcessType.StoredCostCalculation, (int)ProcessStatus.Ready);
+            ) ", (int)ProcessParentType.ProcessParentTypeIndex.PalletLine, (int)ProcessType.ProcessTypeIndex.RecalculateStoredCosts, (int)ProcessStatus.ProcessStatusIndex.Queued);
             }
 
             if (sWhere.Length == 0)

@@ -6,9 +6,7 @@ using System;
 using System.Collections.Generic;
 using System.Data;
 using static Torvovia.Core.RadExtensions;
-using DorleZa.ApplicationLogic.Statical;
 using DorleZa.Models;
-using Torvovia.Core.ThreadManagement;
 using System.Runtime.CompilerServices;
 
 namespace DorleZa.ApplicationLogic.StoredCosts

@@ -8,9 +8,7 @@ using System.Data;
 using System.Data.Common;
 using System.Linq;
 using static Torvovia.Core.RadExtensions;
-using DorleZa.ApplicationLogic.Statical;
 using DorleZa.Models;
-using Torvovia.Core.ThreadManagement;
 using System.Runtime.CompilerServices;
 
 namespace DorleZa.ApplicationLogic.StoredCosts
@@ -176,7 +174,7 @@ namespace DorleZa.ApplicationLogic.StoredCosts
             List<int> sundryCostTypeIds = new List<int>();
             if (costLineArgs != null)
             {
-                sundryCostTypeIds = costLineArgs.get_SundryCostTypeIds("=");
+                sundryCostTypeIds = costLineArgs.SundryCostTypeIds;
             }
             try
             {

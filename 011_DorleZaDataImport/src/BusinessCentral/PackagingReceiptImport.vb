@@ -350,7 +350,7 @@ Namespace BusinessCentral
         Private Function AdjustPackagingMaterialInventory(receiptNumber As String, materialId As Integer, facilityId As Integer, batchNumber As String, quantity As Decimal) As IMethodResult
             Return PackagingInventoryAdjustmentHelper.AdjustPackagingMaterialInventory(
                 _sysArgs,
-                PackagingInventoryAdjustmentHelper.AdjustmentType.Receipt,
+                PackagingInventoryAdjustmentHelper.AdjustmentType.GoodsReceipt,
                 quantity,
                 facilityId,
                 Interfaces.DorleZaConstants.TransTypeIndex.PackagingMaterialReceipt,

@@ -68,7 +68,7 @@ Namespace InstoreProductSummaryCalculator
       filters.InwardsReceiptIds("=") = inwardsReceiptIds
 
       ' Execute the command to fetch the results
-      Using cmd = CreateCommand(_sysArgs, _dbTrans, filters, select_Renamed, filters.CreateWhereFromArrayList, String.Empty, groupBy)
+      Using cmd = CreateCommand(_sysArgs, _dbTrans, filters, select_Renamed, CreateWhereFromArrayList(filters), String.Empty, groupBy)
         Return ExecuteDataTable(_sysArgs, _dbTrans, cmd)
       End Using
     End Function
@@ -112,7 +112,7 @@ Namespace InstoreProductSummaryCalculator
       palletLineFilters.PackJobId("<=") = 0
       filters.MergeFilterParameters(palletLineFilters.FilterParameters)
 
-      Using cmd = CreateCommand(_sysArgs, _dbTrans, filters, select_Renamed, filters.CreateWhereFromArrayList, String.Empty, groupBy)
+      Using cmd = CreateCommand(_sysArgs, _dbTrans, filters, select_Renamed, CreateWhereFromArrayList(filters), String.Empty, groupBy)
         Return ExecuteDataTable(_sysArgs, _dbTrans, cmd)
       End Using
 
@@ -159,7 +159,7 @@ Namespace InstoreProductSummaryCalculator
         palletFilters.PalletStatusIds("=") = inPalletStatus.ToList
         filters.MergeFilterParameters(palletFilters.FilterParameters)
 
-        Using cmd = CreateCommand(_sysArgs, _dbTrans, filters, select_Renamed, filters.CreateWhereFromArrayList, String.Empty, groupBy)
+        Using cmd = CreateCommand(_sysArgs, _dbTrans, filters, select_Renamed, CreateWhereFromArrayList(filters), String.Empty, groupBy)
           instorePackedPalletLineData.Merge(ExecuteDataTable(_sysArgs, _dbTrans, cmd))
         End Using
 
@@ -189,7 +189,7 @@ Namespace InstoreProductSummaryCalculator
       Dim results = New DataTable
 
       Dim filters As New Packrun.FilterArguments
-      Using cmd = CreateCommand(_sysArgs, _dbTrans, filters, select_Renamed, filters.CreateWhereFromArrayList, String.Empty, groupBy)
+      Using cmd = CreateCommand(_sysArgs, _dbTrans, filters, select_Renamed, CreateWhereFromArrayList(filters), String.Empty, groupBy)
         Return ExecuteDataTable(_sysArgs, _dbTrans, cmd)
       End Using
     End Function
@@ -227,7 +227,7 @@ Namespace InstoreProductSummaryCalculator
 
       ' The extra condition is appended to the receipt filter's WHERE clause, which is always set
       ' above.
-      Dim where = filters.CreateWhereFromArrayList & " AND Pallet.PalletId > 0"
+      Dim where = CreateWhereFromArrayList(filters) & " AND Pallet.PalletId > 0"
 
       ' Execute the command to fetch the results
       Using cmd = CreateCommand(_sysArgs, _dbTrans, filters, select_Renamed, where, String.Empty, groupBy)
@@ -267,7 +267,7 @@ Namespace InstoreProductSummaryCalculator
 
         ' Pallets tied to a receipt are excluded here because FetchReceiptTippedSummaries already
         ' counts them from their packs.
-        Dim where = filters.CreateWhereFromArrayList & " AND Pallet.PalletId > 0 AND Pallet.InwardsReceiptId <= 0"
+        Dim where = CreateWhereFromArrayList(filters) & " AND Pallet.PalletId > 0 AND Pallet.InwardsReceiptId <= 0"
 
         ' Execute the command to fetch the results
         Using cmd = CreateCommand(_sysArgs, _dbTrans, filters, select_Renamed, where, String.Empty, groupBy)
@@ -304,7 +304,7 @@ Namespace InstoreProductSummaryCalculator
                     ISNULL(Packrun.PackrunId, - 1)
                 "
 
-      Dim where = filters.CreateWhereFromArrayList & " AND Pallet.PalletId > 0 AND Pallet.InwardsReceiptId <= 0"
+      Dim where = CreateWhereFromArrayList(filters) & " AND Pallet.PalletId > 0 AND Pallet.InwardsReceiptId <= 0"
 
       ' Execute the command to fetch the results
       Using cmd = CreateCommand(_sysArgs, _dbTrans, filters, select_Renamed, where, String.Empty, groupBy)
@@ -371,7 +371,7 @@ Namespace InstoreProductSummaryCalculator
                                 InstoreProductInwardSummaryId
                             FROM
                                 InstoreProductInwardSummary
-                            {filters.CreateWhereFromArrayList}
+                            {CreateWhereFromArrayList(filters)}
                         )
                 "
 

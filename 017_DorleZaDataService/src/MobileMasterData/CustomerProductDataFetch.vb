@@ -196,11 +196,11 @@ Namespace MobileMasterData
             Dim columns() As String = {"CustomerId", "ProductId"}
             ' Prices are keyed by CustomerId and ProductId. If several current periods price the
             ' same pair, the first row found is used.
-            Dim priceLookup = dtPricing.AsEnumerable.ToLookup(Function(dr) dr.GroupData(columns))
+            Dim priceLookup = dtPricing.AsEnumerable.ToLookup(Function(dr) DorleZa.BusinessObjects.Util.GroupData(dr, columns))
             'Add empty price column
             table.AddColumn("Price", 0D)
             For Each dr As DataRow In table.Rows()
-                Dim prices = priceLookup(dr.GroupData(columns)).FirstOrDefault
+                Dim prices = priceLookup(DorleZa.BusinessObjects.Util.GroupData(dr, columns)).FirstOrDefault
                 If Not prices Is Nothing Then
                     dr("Price") = prices.NzDec("Price")
                 End If

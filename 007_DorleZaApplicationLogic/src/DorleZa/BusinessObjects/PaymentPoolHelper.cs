@@ -32,7 +32,7 @@ namespace DorleZa.BusinessObjects
             public bool GstApplicable { get; set; }
 
             public CustomCost(CostType cost, bool isNonPooled)
-                : this(cost.ID.Value, cost.CostTypeCode, cost.CostTypeDescription, cost.AdjustsGrossSales, false)
+                : this(((int)cost.ID), cost.CostTypeCode, cost.CostTypeDescription, cost.AdjustsGrossSales, false)
             {
                 this.ColumnName = string.Format("{0}_Cost", this.Id);
                 this.AdjustedColumnName = string.Format("{0}_CostAdj", this.Id);
@@ -42,7 +42,7 @@ namespace DorleZa.BusinessObjects
             }
 
             public CustomCost(SundryCostType cost, decimal rate, bool gstApplicable)
-                : this(cost.ID.Value, cost.SundryCostTypeCode, cost.SundryCostTypeDescription, false, true)
+                : this(((int)cost.ID), cost.SundryCostTypeCode, cost.SundryCostTypeDescription, false, true)
             {
                 this.ColumnName = string.Format("{0}_SundryCost", this.Id);
                 this.AdjustedColumnName = string.Format("{0}_SundryCostAdj", this.Id);
@@ -146,7 +146,7 @@ namespace DorleZa.BusinessObjects
             PaymentPool pool;
 
             int count = 0;
-            int maxInvoiceNumber = new PaymentInvoice(this._sysArgs).ListAsPaymentInvoices().Select(inv => inv.ID.Value).DefaultIfEmpty(0).Max();
+            int maxInvoiceNumber = new PaymentInvoice(this._sysArgs).ListAsPaymentInvoices().Select(inv => ((int)inv.ID)).DefaultIfEmpty(0).Max();
 
             // Check payment pooling Internal Sales
             result = this.ValidateInternalSales();
@@ -235,7 +235,7 @@ namespace DorleZa.BusinessObjects
                                         case 3:
                                             invoice.PackrunId = levelGroup.Key;
                                             invoice.SupplierModuleId = levelGroup.First().NzInt("SupplierModuleId");
-                                            invoice.InvoiceNumber = string.Format("{0} {1}", invoice.PaymentPool.PaymentPoolDescription, invoice.Packrun.PackrunCode);
+                                            invoice.InvoiceNumber = string.Format("{0} {1}", invoice.PaymentPool.PaymentPoolDescription, invoice.Packrun.DescriptionField);
                                             break;
                                     }
                                     break;
@@ -275,7 +275,7 @@ namespace DorleZa.BusinessObjects
                             throw new Exception();
                         }
 
-                        var invoiceId = invoice.ID.Value;
+                        var invoiceId = ((int)invoice.ID);
 
                         foreach (var dataRow in levelGroup)
                         {
@@ -357,7 +357,7 @@ namespace DorleZa.BusinessObjects
 
         private string GetNextInvoiceNumber()
         {
-            int maxInvoiceNumber = new PaymentInvoice(this._sysArgs).ListAsPaymentInvoices().Select(inv => inv.ID.Value).DefaultIfEmpty(0).Max() + 1;
+            int maxInvoiceNumber = new PaymentInvoice(this._sysArgs).ListAsPaymentInvoices().Select(inv => ((int)inv.ID)).DefaultIfEmpty(0).Max() + 1;
             return maxInvoiceNumber.ToString("0000000");
         }
 
@@ -602,16 +602,16 @@ namespace DorleZa.BusinessObjects
                 var poolSundry = this.PaymentPoolSundryCosts.FirstOrDefault(x => x.SundryCostTypeId == supplierCost.SundryCostTypeId);
                 if (poolSundry != null)
                 {
-                    supplierCost.PaymentPoolSundryCostTypeId = poolSundry.ID.Value;
+                    supplierCost.PaymentPoolSundryCostTypeId = ((int)poolSundry.ID);
                 }
                 return;
             }
 
             var poolCost = this.PaymentPoolCosts.FirstOrDefault(x => x.CostTypeId == costTypeId);
-            if (poolCost != null) { supplierCost.PaymentPoolCostId = poolCost.ID.Value; return; }
+            if (poolCost != null) { supplierCost.PaymentPoolCostId = ((int)poolCost.ID); return; }
 
             var poolCostHU = this.PaymentPoolHandlingUnitCosts.FirstOrDefault(x => x.CostTypeId == costTypeId && x.HandlingUnitId == handlingUnitId);
-            if (poolCostHU != null) { supplierCost.PaymentPoolHandlingUnitCostId = poolCostHU.ID.Value; return; }
+            if (poolCostHU != null) { supplierCost.PaymentPoolHandlingUnitCostId = ((int)poolCostHU.ID); return; }
         }
 
         private IMethodResult ValidateInternalSales()

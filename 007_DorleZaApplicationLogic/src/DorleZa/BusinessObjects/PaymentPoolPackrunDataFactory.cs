@@ -238,7 +238,7 @@ namespace DorleZa.BusinessObjects
                         dr["GrossSalesAdj"] = uniformRate * dr.NzDec("Quantity");
                         dr["GrossSales"] = dr.NzDec("GrossSalesAdj");
 
-                        if (dr.NzInt("PackrunPaymentTypeId") == (int)PackrunPaymentType.PackrunPaymentTypeIndex.Tipped &&
+                        if (dr.NzInt("PackrunPaymentTypeId") == (int)PackrunPaymentType.PackrunPaymentTypeIndex.PaybyTipped &&
                             dr.NzStr("Level") != "Tipped")
                         {
                             dr["CalculatedUnits"] = 0;
@@ -398,7 +398,7 @@ namespace DorleZa.BusinessObjects
         private void AddAdjustedReturns(DataTable poolData)
         {
             PaymentPoolSupplierPaymentLine.FilterArguments filterArgs = new PaymentPoolSupplierPaymentLine.FilterArguments();
-            filterArgs.PaymentPoolId = "=" + _paymentPoolId;
+            filterArgs.set_PaymentPoolId("=", _paymentPoolId);
 
             string sql = @"
             SELECT
@@ -435,7 +435,7 @@ namespace DorleZa.BusinessObjects
                     {
                         int paymentMethodId = row.NzInt("PaymentMethodId");
 
-                        if (paymentMethodId == (int)PaymentMethod.PaymentMethodIndex.QuantityWeight || paymentMethodId == (int)PaymentMethod.PaymentMethodIndex.Weight)
+                        if (paymentMethodId == (int)PaymentMethod.PaymentMethodIndex.QuantityWeight || paymentMethodId == (int)PaymentMethod.PaymentMethodIndex.Kg)
                         {
                             dr["WeightRate"] = row.NzDec("Rate");
                             dr["UnitRate"] = 0;
@@ -680,7 +680,7 @@ namespace DorleZa.BusinessObjects
         ";
 
             Product.FilterArguments args = new Product.FilterArguments();
-            args.Id = "=" + productId;
+            args.set_Id("=", productId);
             string whereClause = Data.CreateWhereFromArrayList(args);
 
             using (DbCommand sqlCmd = Data.CreateCommand(sysArgs, dbTrans, args, sql, whereClause, String.Empty, String.Empty))

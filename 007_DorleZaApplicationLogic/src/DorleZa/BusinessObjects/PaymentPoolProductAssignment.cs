@@ -88,13 +88,13 @@ namespace DorleZa.BusinessObjects
         private bool PoolHasProductAssigned(int paymentPoolId)
         {
             var filterArgs = new Pack.FilterArguments();
-            filterArgs.PaymentPoolId = paymentPoolId;
-            filterArgs.PoolManuallyAssigned = false;
+            filterArgs.set_PaymentPoolId("=", paymentPoolId);
+            filterArgs.set_PoolManuallyAssigned("=", false);
             var strBaseSql = "SELECT COUNT(PackID) AS PackCount FROM Pack";
             var strWhere = Data.CreateWhereFromArrayList(filterArgs);
             using (var cmd = Data.CreateCommand(_sysArgs, _trans, filterArgs, strBaseSql, strWhere))
             {
-                var numAssigned = Data.ExecuteScalar<int>(_sysArgs, cmd);
+                var numAssigned = Data.ExecuteScalar<int>(_sysArgs, _trans, cmd, 0);
                 return numAssigned > 0;
             }
         }
@@ -106,8 +106,8 @@ namespace DorleZa.BusinessObjects
         private void UnassignCurrentPacks(int paymentPoolId)
         {
             Pack.FilterArguments filterArgs = new Pack.FilterArguments();
-            filterArgs.PaymentPoolId = paymentPoolId;
-            filterArgs.PoolManuallyAssigned = false;
+            filterArgs.set_PaymentPoolId("=", paymentPoolId);
+            filterArgs.set_PoolManuallyAssigned("=", false);
 
             var strWhere = Data.CreateWhereFromArrayList(filterArgs);
             var strSQL = "UPDATE Pack SET PaymentPoolId = -1";

@@ -1248,6 +1248,11 @@ Partial Public Class MasterDataSet
                 Return Me.columnCustomerDeliveryAddressCode
             End Get
         End Property
+        Public ReadOnly Property CustomerCodeColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnCustomerCode
+            End Get
+        End Property
         Public ReadOnly Property DeliveryAddressColumn() As Global.System.Data.DataColumn
             Get
                 Return Me.columnDeliveryAddress
@@ -1292,6 +1297,11 @@ Partial Public Class MasterDataSet
         Public ReadOnly Property CustomerDeliveryAddressCode() As String
             Get
                 Return CType(Me(Me.tableCustomerDeliveryAddress.CustomerDeliveryAddressCodeColumn),String)
+            End Get
+        End Property
+        Public ReadOnly Property CustomerCode() As String
+            Get
+                Return CType(Me(Me.tableCustomerDeliveryAddress.CustomerCodeColumn),String)
             End Get
         End Property
         Public ReadOnly Property DeliveryAddress() As String
@@ -1754,6 +1764,11 @@ Partial Public Class MasterDataSet
                 Return Me.columnSiteDeliveryAddressCode
             End Get
         End Property
+        Public ReadOnly Property SiteCodeColumn() As Global.System.Data.DataColumn
+            Get
+                Return Me.columnSiteCode
+            End Get
+        End Property
         Public ReadOnly Property DeliveryAddressColumn() As Global.System.Data.DataColumn
             Get
                 Return Me.columnDeliveryAddress
@@ -1798,6 +1813,11 @@ Partial Public Class MasterDataSet
         Public ReadOnly Property SiteDeliveryAddressCode() As String
             Get
                 Return CType(Me(Me.tableSiteDeliveryAddress.SiteDeliveryAddressCodeColumn),String)
+            End Get
+        End Property
+        Public ReadOnly Property SiteCode() As String
+            Get
+                Return CType(Me(Me.tableSiteDeliveryAddress.SiteCodeColumn),String)
             End Get
         End Property
         Public ReadOnly Property DeliveryAddress() As String

@@ -22,6 +22,7 @@ Partial Public Class Despatch
     ''' <summary>Despatch status ids (DespatchStatusId).</summary>
     Public Enum DespatchStatusList
         Closed = 4 ' value not given by any caller
+        Collected = 5 ' value not given by any caller
     End Enum
 
     Private _order As Order

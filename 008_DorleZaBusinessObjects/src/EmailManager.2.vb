@@ -264,6 +264,7 @@ Public Class WebPortalEmailManager
         Accepted
         Declined
         Updated
+        PendingEmailAlerts
     End Enum
 
     Public Sub New(ByVal sysArgs As ISystemArguments)

@@ -30,6 +30,9 @@ Public Class InwardsReceiptStatus
 		Processing = 2
 		Received = 3
 		Occupied = Received
+		Temporary = 4 ' value not given by any caller
+		Stock = 5 ' value not given by any caller
+		Open = 6 ' value not given by any caller
 	End Enum
 	''' <summary>
 	''' Maps property names to column names for filter expressions. Any member not listed here

@@ -80,6 +80,8 @@ Public Class InwardsReceiptType
     [FromFacility]
     [FromSupplier]
     [FromSeed]
+    Pallet = 7 ' value not given by any caller
+    Import = 8 ' value not given by any caller
   End Enum
 
 #End Region

@@ -1286,6 +1286,7 @@ Public Class OrderType
         Internal = 13 ' value not given by any caller
         SalesOrder = Sale
         ColourPacking = 14 ' value not given by any caller
+        ReturnOrder = 15 ' value not given by any caller
     End Enum
 
 #End Region

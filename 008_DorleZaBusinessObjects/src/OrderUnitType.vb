@@ -1200,5 +1200,6 @@ Public Class OrderUnitType
         Trays = Pack
         Pallet = DorleZa.Interfaces.DorleZaConstants.OrderUnitTypeIndex.Pallets
         Both = 13 ' value not given by any caller
+        TrayOrUnit = 14 ' value not given by any caller
     End Enum
 End Class

@@ -1100,6 +1100,7 @@ Public Class PricingPeriodType
         Undefined = 0
         Customer = 1
         Supplier = 2
+        Day = 3 ' value not given by any caller
     End Enum
 
 #End Region 'Constants

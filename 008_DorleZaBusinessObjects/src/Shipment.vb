@@ -159,12 +159,44 @@ Public Class Shipment
         End Set
     End Property
 
+    Public Property Voyage As String
+        Get
+            Return CType(mDataRow("Voyage"), String)
+        End Get
+        Set(ByVal value As String)
+            mDataRow("Voyage") = value
+        End Set
+    End Property
+
+    Public Property GardeLinDispatchId As Integer
+        Get
+            Return CType(mDataRow("GardeLinDispatchId"), Integer)
+        End Get
+        Set(ByVal value As Integer)
+            mDataRow("GardeLinDispatchId") = value
+        End Set
+    End Property
+
 #End Region
 
 #Region " Methods "
 
     Public Overrides Function CreateInstanceOfFilterArguments() As IFilterArguments
         Return New FilterArguments()
+    End Function
+
+    ''' <summary>
+    ''' The day the goods are available at a facility: the arrival at the destination port plus the
+    ''' facility's days to arrive from that port, else the receipt date. The shipment is saved.
+    ''' </summary>
+    Public Function SetAvailableDate(ByVal facilityId As Integer, ByVal receiptedDate As Date) As IMethodResult
+        Dim daysToArrive As New FacilityDaysToArrive(mSysArgs, mDbTransaction)
+        If daysToArrive.OpenRecordByFacilityIdPortId(facilityId, DestinationPortId).Result = IMethodResult.MethodResultStatus.Successful Then
+            AvailableDate = EstimatedArrivalDate.AddDays(daysToArrive.DaysToArrive)
+        Else
+            AvailableDate = receiptedDate
+        End If
+        Return SaveRecord()
     End Function
 
     Public Function ListAsShipmentsByDestinationPortId(ByVal value As Integer, ByVal deletedDate As DateTime) As List(Of Shipment)
@@ -191,6 +223,8 @@ Public Class Shipment
             .Columns.Add(New DataColumn("EstimatedDepartureDate", GetType(DateTime)))
             .Columns.Add(New DataColumn("EstimatedArrivalDate", GetType(DateTime)))
             .Columns.Add(New DataColumn("AvailableDate", GetType(DateTime)))
+            .Columns.Add(New DataColumn("Voyage", GetType(String)) With {.DefaultValue = ""})
+            .Columns.Add(New DataColumn("GardeLinDispatchId", GetType(Integer)) With {.DefaultValue = -1})
             .Columns.Add(New DataColumn("DeletedDate", GetType(DateTime)) With {.DefaultValue = Torvovia.Interfaces.Constants.EmptyDateValue})
             .Columns.Add(New DataColumn("CreatedDateTime", GetType(DateTime)))
             .Columns.Add(New DataColumn("ConcurTimeStamp", GetType(Byte())))

@@ -183,7 +183,7 @@ Partial Public Class BctiReportFenmeBex
             Dim grower = _paymentInvoice.Supplier.Entity
             ' Only the first address of the configured type is used.
             Dim growerAddress = grower.EntityAddresss.
-                    Where(Function(s) CType(s.GetAttribute("EntityAddressTypeId"), Integer) = invoiceAddressTypeId).
+                    Where(Function(s) CType(s.GetDataRowValue("EntityAddressTypeId"), Integer) = invoiceAddressTypeId).
                     FirstOrDefault()
             If growerAddress IsNot Nothing Then
                 Dim line1 = String.Format("{0} {1}", growerAddress.StreetNumber, growerAddress.StreetRoad)

@@ -123,10 +123,10 @@ Partial Public Class DespatchSalesInvoiceReport
 
             ' this allows you to produce an invoice that mixes trays and kgs
             ' but will aggregate all trays together
-            If (_currentOrderUnit = ApplicationLogic.OrderUnitTypeApp.Trays OrElse _
-                _currentOrderUnit = ApplicationLogic.OrderUnitTypeApp.Pallet) AndAlso
-               (dr.NzInt("OrderUnitTypeID") = ApplicationLogic.OrderUnitTypeApp.Trays OrElse _
-                dr.NzInt("OrderUnitTypeID") = ApplicationLogic.OrderUnitTypeApp.Pallet) Then
+            If (_currentOrderUnit = OrderUnitType.OrderUnitTypeIndex.Trays OrElse _
+                _currentOrderUnit = OrderUnitType.OrderUnitTypeIndex.Pallet) AndAlso
+               (dr.NzInt("OrderUnitTypeID") = OrderUnitType.OrderUnitTypeIndex.Trays OrElse _
+                dr.NzInt("OrderUnitTypeID") = OrderUnitType.OrderUnitTypeIndex.Pallet) Then
 
                 ' Trays and pallets are treated as the same unit, so they can be totalled
                 ' together.
@@ -143,7 +143,7 @@ Partial Public Class DespatchSalesInvoiceReport
         Next
 
         'if multiple orders then disable quantity
-        If nullOrderUnitTypeIDCount > 0 AndAlso _currentOrderUnit <> ApplicationLogic.OrderUnitTypeApp.Trays Then
+        If nullOrderUnitTypeIDCount > 0 AndAlso _currentOrderUnit <> OrderUnitType.OrderUnitTypeIndex.Trays Then
             ' Rows without a unit hide the total unless the unit found is Trays. If every row is
             ' null, the unit stays -99 and the total is hidden.
             lblTotalQuantityLabel.Visible = False

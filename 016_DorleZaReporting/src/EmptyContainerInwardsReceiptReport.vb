@@ -58,7 +58,7 @@ Public Class EmptyContainerInwardsReceiptReport
         'Issued Items
         Dim transactionFilterArgs As New vw_EmptyContainerTransactionReport.FilterArguments
         transactionFilterArgs.InwardsReceiptId("=") = inwardsReceiptId
-        transactionFilterArgs.EmptyContainerTransactionTypeId("=") = EmptyContainerTransactionTypeEnum.Issue
+        transactionFilterArgs.EmptyContainerTransactionTypeId("=") = EmptyContainerTransactionType.EmptyContainerTransactionTypeIndex.Issue
 
         _issuedDt = New vw_EmptyContainerTransactionReport(mSysArgs).ListAsDataTable(transactionFilterArgs)
 
@@ -66,7 +66,7 @@ Public Class EmptyContainerInwardsReceiptReport
         Dim transactionFilterArgsIn As New vw_EmptyContainerTransactionReport.FilterArguments
         transactionFilterArgsIn.InwardsReceiptId("=") = inwardsReceiptId
         ' Returned rows are the Receipt transaction type, passed as a one-item ID list.
-        transactionFilterArgsIn.EmptyContainerTransactionTypeIds("=") = {CInt(EmptyContainerTransactionTypeEnum.Receipt)}.ToList
+        transactionFilterArgsIn.EmptyContainerTransactionTypeIds("=") = {CInt(EmptyContainerTransactionType.EmptyContainerTransactionTypeIndex.Receipt)}.ToList
 
         _returnedDt = New vw_EmptyContainerTransactionReport(mSysArgs).ListAsDataTable(transactionFilterArgsIn)
 

@@ -16,6 +16,14 @@ Public Class InvoiceSummaryReport
     Private _currentGST As Decimal = 0
     Private _currentTotal As Decimal = 0
 
+    ''' <summary>
+    ''' Who pays the packaging charge: the OutputChargeGL value of a row.
+    ''' </summary>
+    Private Enum PackagingChargePayableBy
+        DorleZa = 1 ' value not given by any caller
+        CustomerWarehouse = 2 ' value not given by any caller
+    End Enum
+
 
 #Region " Initialisation "
     Public Sub New(ByVal sysArgs As ISystemArguments, ByVal szReportTitle As String)

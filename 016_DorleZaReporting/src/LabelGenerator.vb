@@ -4,7 +4,7 @@ Imports DevExpress.XtraReports.UI
 Imports DorleZa.BusinessObjects.LabelPrinting
 Imports System.Runtime.CompilerServices
 Imports DorleZa.BusinessObjects.Packing
-Imports DorleZa.BusinessObjects.PackingRequestArgsFactory
+Imports DorleZa.BusinessObjects.Packing.PackingRequestArgsFactory
 Imports DorleZa.Interfaces.Enumerators
 Imports DorleZa.RegistryWrappers
 Imports DorleZa.BusinessObjects.PrinterType

@@ -52,7 +52,7 @@ Public Class PackRunReportHelper
                             ' regrades. If the record cannot be opened, the title is left
                             ' unchanged.
                             If pr.OpenRecord(packrunId).Result = IMethodResult.MethodResultStatus.Successful Then
-                                If pr.PackrunTypeId = DorleZa.BusinessObjects.Packrun.PackrunTypes.Repack Then
+                                If pr.PackrunTypeId = DorleZa.Interfaces.Enumerators.PackrunTypeIndex.Repack Then
                                     reportTitle = String.Format("Regrade {0} (Repack {1})", reportTitle, _
                                                                 pr.RegradePackrun.PackrunCode)
                                 End If
@@ -161,7 +161,7 @@ Public Class PackRunReportHelper
                     'original packrun so we can loop through all the regrades, and then
                     'set the report title to the underlying code, e.g. 1q6rtdit1979.r1
 
-                    If pr.PackrunTypeId = Packrun.PackrunTypes.Repack Then
+                    If pr.PackrunTypeId = DorleZa.Interfaces.Enumerators.PackrunTypeIndex.Repack Then
                         'reassign pr
                         pr = pr.RegradePackrun
                         ' pr now points at the original packrun, so the title carries the original

@@ -221,10 +221,10 @@ Partial Public Class RunPackoutReportBRADANORCombined
 
             Dim minSize As String = Aggregate dr In reportData
                                     Where dr("GradeCode") = gradeCode
-                                    Into Min(CStr(dr("ProductSizeCode")))
+                                    Select CStr(dr("ProductSizeCode")) Into Min()
             Dim maxSize As String = Aggregate dr In reportData
                                     Where dr("GradeCode") = gradeCode
-                                    Into Max(CStr(dr("ProductSizeCode")))
+                                    Select CStr(dr("ProductSizeCode")) Into Max()
 
             Dim packed As Decimal
             If singleProductDr.Count <> 0 Then

@@ -54,18 +54,18 @@ Public Class RunPackoutReportBrasaZaquash
 
     Private Sub LoadReportData()
         ' set criteria
-        With New vw_RunPackoutReport.FilterArguments
+        Dim args As New vw_RunPackoutReport.FilterArguments
+        With args
             .PackrunId("=") = _packrunId
             If Registry.AppReg(mSysArgs).PalletisedProductOnlyForReporting Then
                 ' Rows with PalletId -1 are dropped only when PalletisedProductOnlyForReporting is
                 ' on.
                 .PalletId("<>") = -1
             End If
-            Dim dt = New vw_RunPackoutReport(mSysArgs).ListAsDataTable(
-                                        CType(.Self, Torvovia.Interfaces.IFilterArguments),
-                                        SortList:=New Torvovia.BusinessObjects.KeySort(
-                                    {Torvovia.BusinessObjects.KeySort.nvp(Packrun.TKeyFields.GradeCode)})
-                                        )
+            ' Rows sorted by grade code
+            Dim dt = New vw_RunPackoutReport(mSysArgs).ListAsDataTable(args)
+            dt.DefaultView.Sort = vw_RunPackoutReport.FieldNames.GradeCode
+            dt = dt.DefaultView.ToTable()
             If dt.Rows.Count > 0 Then
                 ' All rows share one PackrunId, so the first row stands for the whole run.
                 _runSupplier = CStr(dt.Rows(0)("SupplierDescription"))

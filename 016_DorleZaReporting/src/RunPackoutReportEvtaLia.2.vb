@@ -18,6 +18,11 @@ Partial Public Class RunPackoutReportEvtaLia
         _packrunIds = packrunIds
         _rejectAnalysisReport = rejectAnalysisReport
         Me.DisplayName = reportTitle
+        ' The packout rows of the packruns, as the other packout reports load them.
+        Dim filter As New vw_RunPackoutSummaryReport.FilterArguments
+        filter.PackrunIds("=") = _packrunIds
+        _packoutReportDt = New vw_RunPackoutSummaryReport(_sysArgs).ListAsDataTable(filter)
+        Me.DataSource = _packoutReportDt
     End Sub
 
     Friend WithEvents XrTableCell33 As DevExpress.XtraReports.UI.XRTableCell

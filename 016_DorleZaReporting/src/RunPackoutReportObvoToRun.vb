@@ -48,7 +48,7 @@ Public Class RunPackoutReportObvoToRun
         ' the main view takes a named parameter.
         Dim filterArgsTippedReport = New vw_RunPackoutReportTreeRunTipped.FilterArguments
         filterArgsTippedReport.PackrunId = _packrunId
-        filterArgs.AddParameter(objectName, "PackrunId", DbType.Int32, _packrunId)
+        filterArgs.AddParameter(objectName, "PackrunId", DbType.Int32, _packrunId, "=")
 
         Dim BizvwRunPackoutReport1 = New vw_RunPackoutReportTreeRun(_sysArgs)
         Me._packoutReportDt = BizvwRunPackoutReport1.ListAsDataTable(filterArgs)

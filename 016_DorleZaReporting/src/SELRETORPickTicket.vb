@@ -100,7 +100,7 @@ Partial Public Class SELRETORPickTicket
         Dim despatchBO = New BusinessObjects.Despatch(_sysArgs)
         ' Only the Revised property is loaded for the despatch whose Id equals despatchId. Nothing
         ' else on despatchBO is read here.
-        despatchBO.OpenRecordWithProperties(New BusinessObjects.Despatch.FilterArguments With {.Id = {"=", despatchId}},
+        despatchBO.OpenRecordWithProperties(New BusinessObjects.Despatch.FilterArguments With {.Id = despatchId},
                                             {"Revised"})
 
         ' The Contains check stops the prefix being added twice if the header is printed again on

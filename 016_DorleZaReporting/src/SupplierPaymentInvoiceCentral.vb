@@ -338,7 +338,7 @@ Public Class SupplierPaymentInvoiceCentral
         'remove out throughput cost
         For idx = costData.Rows.Count - 1 To 0 Step -1
             ' Walking backwards keeps RemoveAt from shifting rows not yet visited.
-            If NzInt(costData.Rows(idx), "CostTypeId") = VirtualCostType.ThroughputCost Then
+            If NzInt(costData.Rows(idx), "CostTypeId") = CostType.CostTypeIndex.Throughput Then
                 ' With several throughput rows, the last one visited decides whether GST applies.
                 applyCostGst = CBool(costData.Rows(idx)("GSTApplicable"))
                 costData.Rows.RemoveAt(idx)

@@ -32,6 +32,28 @@ Partial Public Class EmailBacklog
         Failed = 3
     End Enum
 
+    ''' <summary>
+    ''' The kind of e-mail a backlog record carries.
+    ''' </summary>
+    Public Enum Type
+        Dispatch = 1 ' value not given by any caller
+    End Enum
+
+    ''' <summary>
+    ''' Queues a report e-mail as a Pending backlog record. The table keeps no report type, record id
+    ''' or title, so only the addresses, subject and body are stored.
+    ''' </summary>
+    Public Shared Function CreateRecord(ByVal sysArgs As ISystemArguments, ByVal reportTypeId As Integer, ByVal recordId As Integer, ByVal title As String, ByVal subject As String, ByVal body As String, ByVal toAddress As String, ByVal fromAddress As String, ByVal emailType As Type) As IMethodResult
+        Dim backlog As New EmailBacklog(sysArgs)
+        backlog.AddNew()
+        backlog.ToAddress = toAddress
+        backlog.FromAddress = fromAddress
+        backlog.Subject = subject
+        backlog.Body = body
+        backlog.EmailBacklogStatus = Status.Pending
+        Return backlog.SaveRecord()
+    End Function
+
 #Region "FilterArguments Class"
     ''' <summary>
     ''' Implementation Class of <see cref="BaseFilterArguments">BaseFilterArguments</see>

@@ -133,7 +133,7 @@ Partial Public Class PurchaseOrderInvoice
 
                 Select Case ec.EntityCommunicationTypeId
 
-                    Case EntityCommunicationType.Phone
+                    Case EntityCommunicationType.EntityCommunicationTypeIndex.Phone
                         cellSupplierPhone.Text = "Phone: " & ec.Detail
                 End Select
             Next
@@ -162,7 +162,7 @@ Partial Public Class PurchaseOrderInvoice
 
                     ' When the facility has no phone entry, phone is Nothing and the cell shows
                     ' only the "Phone: " prefix.
-                    Dim phone As String = .Entity.EntityCommunications.Where(Function(ec) ec.EntityCommunicationTypeId = EntityCommunicationType.Phone).FirstOrDefault()?.Detail
+                    Dim phone As String = .Entity.EntityCommunications.Where(Function(ec) ec.EntityCommunicationTypeId = EntityCommunicationType.EntityCommunicationTypeIndex.Phone).FirstOrDefault()?.Detail
                     cellFacilityPhone.Text = "Phone: " & phone
 
                     Dim ea As EntityAddress = .Entity.EntityAddresss.Where(Function(c) c.EntityAddressTypeId = physAddressTypeId).FirstOrDefault

@@ -1215,6 +1215,7 @@ Public Class CustomFileFormatFileType
         Undefined = 0
         Csv = 1
         Excel = 2
+        CsvFileHeaderAndLines = 3 ' value not given by any caller
     End Enum
 
 End Class

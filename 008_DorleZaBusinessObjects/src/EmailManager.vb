@@ -13,6 +13,7 @@ Public Class EmailManager
         Report = 0
         File = 1
         Path = 2
+        Stream = 3 ' value not given by any caller
     End Enum
 
     Private Const ValidationErr As String = " email address is either blank or invalid. Please correct this first"

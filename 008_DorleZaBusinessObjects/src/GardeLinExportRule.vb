@@ -1221,6 +1221,8 @@ Public Class GardeLinExportRule
         Prompt = 1
         Always = 2
         Never = 3
+        ByFacility = 1 ' the default of the registry's DespatchExportRuleId
+        ByOrder = 2 ' value not given by any caller
     End Enum
 
 End Class

@@ -123,11 +123,11 @@ Public Class AgriSmartExport
     Private Function FetchPayrollData() As DataTable
         Dim dt As New DataTable
         ' The same filter drives both listings. This one supplies the output rows.
-        Dim pdt = New vw_AgriSmartPayrollExport(_sysArgs).ListAsDataTableForExport(FetchArgs())
+        Dim pdt = New vw_AgriSmartPayrollExport(_sysArgs, Nothing).ListAsDataTableForExport(FetchArgs())
         If pdt Is Nothing OrElse pdt.Rows.Count = 0 Then Return pdt
 
         ' The second listing supplies the PackID values to mark.
-        Dim sdt = New vw_AgriSmartPayrollExport(_sysArgs).ListAsDataTable(FetchArgs())
+        Dim sdt = New vw_AgriSmartPayrollExport(_sysArgs, Nothing).ListAsDataTable(FetchArgs())
         ' Distinct makes each pack marked once. The query is deferred and runs over the copy
         ' when SetPacksToExported counts it.
         _packIds = sdt.Copy.AsEnumerable.Select(Function(row) row.NzInt("PackID")).Distinct
@@ -174,5 +174,9 @@ Public Class AgriSmartExport
         End Try
 
     End Function
+
+    Private Enum PackStatusIdEnum
+        PayrollExported = 20 ' value not given by any caller
+    End Enum
 
 End Class

@@ -30,7 +30,7 @@ Public Class AlratraDataExport
 
     Public Function GetAlratraExportData(packDateFrom As Date, packDateTo As Date) As DataTable
 
-        Dim alratraData As New vw_ALRATRADataExport(_sysargs)
+        Dim alratraData As New vw_ALRATRADataExport(_sysargs, Nothing)
         Dim filter As vw_ALRATRADataExport.FilterArguments = New vw_ALRATRADataExport.FilterArguments
 
         filter.PackedOnDateRangeSet(packDateFrom, packDateTo)

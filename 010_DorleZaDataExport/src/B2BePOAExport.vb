@@ -218,7 +218,7 @@ Public Class B2bePOAExport
         Dim oDespatchRetrieved As New Despatch(_sysArgs)
         _despatchId = despatchId
         Dim eef As New EdiExportFormat(_sysArgs)
-        If eef.OpenRecord(EdiExportFormat.EdiExportFormatIndex.B2bePurchaseOrderAmend).Result <> IMethodResult.MethodResultStatus.Success Then Throw New Exception("Error opening EDI Export Format for B2Be.")
+        If eef.OpenRecord(EdiExportFormat.EdiExportFormatIndex.B2BeExport).Result <> IMethodResult.MethodResultStatus.Success Then Throw New Exception("Error opening EDI Export Format for B2Be.")
 
         Dim result As IMethodResult = oDespatchRetrieved.OpenRecord(despatchId)
         If result.Result <> IMethodResult.MethodResultStatus.Success Then

@@ -529,7 +529,7 @@ Public Class B2beEdiExport
             filterArgs.ProductId = product.ID
 
             Dim props As New List(Of String)
-            props.Add(ProductToOrderProduct.PropertyNames.OrderProductId)
+            props.Add(ProductToOrderProduct.FieldNames.OrderProductId)
 
             Dim orderProductId As Integer
             If p2op.OpenRecordWithProperties(filterArgs, props).Result = IMethodResult.MethodResultStatus.Successful Then

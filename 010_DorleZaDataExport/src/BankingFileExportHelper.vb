@@ -14,7 +14,7 @@ Public Class BankingFileExportHelper
             args.PaymentInvoiceIds = paymentInvoiceIds.ToList
         End If
 
-        Dim vwPaymentInvoiceLines As New vw_ExportPaymentLines(sysArgs)
+        Dim vwPaymentInvoiceLines As New vw_ExportPaymentLines(sysArgs, Nothing)
 
         Return vwPaymentInvoiceLines.ListAsDataTable(args)
 

@@ -291,7 +291,7 @@ Public MustInherit Class BaseCustomFileExport
             If value.GetType Is GetType(String) AndAlso
                 Date.TryParse(CStr(value), date1) AndAlso
                 columnName.ToLower.EndsWith("date") Then
-                value = Format(date1, "yyyy-MM-dd")
+                value = Strings.Format(date1, "yyyy-MM-dd")
             End If
 
             'set no formatting
@@ -362,22 +362,22 @@ Public MustInherit Class BaseCustomFileExport
                     Dim fieldName = String.Format("[{0}]", mapping.CustomFileFormatMappingExportField.CustomFileFormatMappingExportFieldDescription.Replace(" ", ""))
                     'add as selected field
                     Select Case mapping.CustomFileFormatMappingGroupTypeId
-                        Case DorleZa.BusinessObjects.CustomFileFormatMapping.CustomFileFormatMappingGroupTypes.Sum
+                        Case DorleZa.BusinessObjects.CustomFileFormatMappingGroupType.CustomFileFormatMappingGroupTypeIndex.Sum
                             qb.Sum(view, fieldName, mapping.ColumnName)
-                        Case DorleZa.BusinessObjects.CustomFileFormatMapping.CustomFileFormatMappingGroupTypes.Count
+                        Case DorleZa.BusinessObjects.CustomFileFormatMappingGroupType.CustomFileFormatMappingGroupTypeIndex.Count
                             qb.Count(view, fieldName, mapping.ColumnName)
-                        Case DorleZa.BusinessObjects.CustomFileFormatMapping.CustomFileFormatMappingGroupTypes.Min
+                        Case DorleZa.BusinessObjects.CustomFileFormatMappingGroupType.CustomFileFormatMappingGroupTypeIndex.Minimum
                             qb.Min(view, fieldName, mapping.ColumnName)
-                        Case DorleZa.BusinessObjects.CustomFileFormatMapping.CustomFileFormatMappingGroupTypes.Max
+                        Case DorleZa.BusinessObjects.CustomFileFormatMappingGroupType.CustomFileFormatMappingGroupTypeIndex.Maximum
                             qb.Max(view, fieldName, mapping.ColumnName)
                         Case Else
                             qb.Select(view, {fieldName})
                     End Select
 
                     Select Case mapping.CustomFileFormatMappingSortTypeId
-                        Case DorleZa.BusinessObjects.CustomFileFormatMapping.CustomFileFormatMappingSortTypes.Ascending
-                            qb.OrderBy(fieldName)
-                        Case DorleZa.BusinessObjects.CustomFileFormatMapping.CustomFileFormatMappingSortTypes.Descending
+                        Case DorleZa.BusinessObjects.CustomFileFormatMappingSortType.CustomFileFormatMappingSortTypeIndex.Ascending
+                            qb.OrderBy(fieldName, SortingOptions.Ascending)
+                        Case DorleZa.BusinessObjects.CustomFileFormatMappingSortType.CustomFileFormatMappingSortTypeIndex.Descending
                             qb.OrderBy(fieldName, SortingOptions.Descending)
                     End Select
                 End If
@@ -418,7 +418,7 @@ Public Class DebitInvoiceCustomFileExport
         ' so the grouping and sorting set on the mappings hold within one group, not across
         ' the whole file.
         For Each invoiceGroup In Ids.InBatches(800)
-            Dim view As New vw_CustomFileExportDebits(SysArgs)
+            Dim view As New vw_CustomFileExportDebits(SysArgs, Nothing)
             Dim filterArgs As New vw_CustomFileExportDebits.FilterArguments()
             filterArgs.DebitNoteIds("=") = invoiceGroup.ToList
             fileData.Merge(GetViewDataTable(view, filterArgs))

@@ -75,9 +75,9 @@ Public Class BcPackagingConsumption
             For Each tt In newDt.AsEnumerable.GroupBy(Function(row) CInt(row("TransTypeId")))
 
                 Select Case tt.Key
-                    Case TransType.TransTypeIndex.StockTake
+                    Case TransType.TransTypeIndex.BulkCalculateAdjustment
                         _packagingLines.AddRange(BulkCalculateLines(tt.CopyToDataTable, lineNumber))
-                    Case TransType.TransTypeIndex.ManualAdjustmentToInventoryLevel
+                    Case TransType.TransTypeIndex.ManualAdjustment
                         _packagingLines.AddRange(ManualAdjustmentLines(tt.CopyToDataTable, lineNumber))
                 End Select
             Next

@@ -77,15 +77,15 @@ Public Class SalesInvoiceCustomFileExport
             ' The format record decides which invoice view is used. An unset or unlisted secondary
             ' source falls back to the plain sales invoice view.
             Select Case myCFF.CustomFileFormatSecondaryExportSourceId
-                Case CustomFileFormatSecondaryExportSource.CustomFileFormatSecondaryExportSourceIndex.vw_CustomFileExportSaleInvoicePalletSummary
+                Case CustomFileFormatSecondaryExportSource.CustomFileFormatSecondaryExportSourceIndex.SalesInvoicePalletSummary
                     results.Merge(GetViewDataTable(
                               New vw_CustomFileExportSaleInvoicePalletSummary(SysArgs, Nothing),
                               New vw_CustomFileExportSaleInvoicePalletSummary.FilterArguments With {.SalesInvioceIds = myBatch.ToList}))
-                Case CustomFileFormatSecondaryExportSource.CustomFileFormatSecondaryExportSourceIndex.vw_CustomFileExportSaleInvoiceHandlingUnitSummary
+                Case CustomFileFormatSecondaryExportSource.CustomFileFormatSecondaryExportSourceIndex.SalesInvoiceHandlingUnitSummary
                     results.Merge(GetViewDataTable(
                               New vw_CustomFileExportSaleInvoiceHandlingUnitSummary(SysArgs, Nothing),
                               New vw_CustomFileExportSaleInvoiceHandlingUnitSummary.FilterArguments With {.SalesInvioceIds = myBatch.ToList}))
-                Case CustomFileFormatSecondaryExportSource.CustomFileFormatSecondaryExportSourceIndex.vw_CustomFileExportSaleInvoicePackagingMaterialSummary
+                Case CustomFileFormatSecondaryExportSource.CustomFileFormatSecondaryExportSourceIndex.SalesInvoicePackagingMaterialSummary
                     results.Merge(GetViewDataTable(
                               New vw_CustomFileExportSaleInvoicePackagingMaterialSummary(SysArgs, Nothing),
                               New vw_CustomFileExportSaleInvoicePackagingMaterialSummary.FilterArguments With {.SalesInvioceIds = myBatch.ToList}))
@@ -340,7 +340,7 @@ Public Class PackrunCustomFileExport
     Public Overrides Function GetFileName() As String
         Dim myPackrun As New Packrun(SysArgs)
         myPackrun.OpenRecord(PackrunId)
-        Return $"{myPackrun.PackrunCode}{GetFileExtension()}"
+        Return $"{myPackrun.DescriptionField}{GetFileExtension()}"
     End Function
 
     Protected Overrides Function GetFileData() As DataTable

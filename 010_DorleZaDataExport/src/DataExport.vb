@@ -33,8 +33,8 @@ Public Class GeniExport
             Dim exportFolder As String = AppReg(_sysArgs).InvoiceExportFolder
             ' Purchase orders go to their own CCX/CCXT pair; every other type shares one CIX/CIXT
             ' pair.
-            Dim poRows = (From row In exportData Where row("TypeId") = InvoiceType.PurchaseOrder Select CInt(row("Id")))
-            Dim invoiceRows = (From row In exportData Where row("TypeId") <> InvoiceType.PurchaseOrder)
+            Dim poRows = (From row In exportData Where row("TypeId") = BusinessObjects.Util.InvoiceType.PurchaseOrder Select CInt(row("Id")))
+            Dim invoiceRows = (From row In exportData Where row("TypeId") <> BusinessObjects.Util.InvoiceType.PurchaseOrder)
             
             ' With empty input neither branch runs and success is still returned.
             If poRows.Count > 0 Then
@@ -65,7 +65,7 @@ Public Class GeniExport
     Private Sub ExportPurchaseOrders(ids As List(Of Integer), exportFolder As String)
         Dim filter As New vw_InvoiceLinesExport.FilterArguments()
         filter.Ids("=") = ids
-        filter.TypeId("=") = InvoiceType.PurchaseOrder
+        filter.TypeId("=") = BusinessObjects.Util.InvoiceType.PurchaseOrder
         ' Lines already marked exported are dropped, so rerunning the same ids writes nothing new
         ' for them.
         filter.Exported("=") = False
@@ -133,7 +133,7 @@ Public Class GeniExport
             csvDt = CreateTrasactionCsvDt(batchNo, dt)
         End If
 
-        csvDt.TableName = [Enum].GetName(GetType(CsvFileWriter.CsvTableNames), CsvFileWriter.CsvTableNames.PayRuns)
+        csvDt.TableName = [Enum].GetName(GetType(CsvFileWriter.CsvTableNames), CsvFileWriter.CsvTableNames.DetailLines)
         ds.Tables.Add(csvDt)
         Dim csvFile As IMethodResult = New CsvFileWriter(ds, exportFolder, fileName).CreateCsvFile()
         ' Any writer failure becomes an exception, which stops the caller before it marks records.
@@ -176,12 +176,12 @@ Public Class GeniExport
             dr("TRREF") = invoiceNumber
             Dim invTypeId = CInt(grpFirstItem("TypeId"))
             Dim invicoeType As String
-            ' Rebate is written as "C", supplier debit note as "D", and every other type as "I".
+            ' A credit is written as "C", a debit note as "D", and every other type as "I".
             ' The detail file uses the same mapping.
             Select Case invTypeId
-                Case CInt(InvoiceType.Rebate)
+                Case CInt(BusinessObjects.Util.InvoiceType.CreditInvoice)
                     invicoeType = "C"
-                Case CInt(InvoiceType.SupplierDebitNote)
+                Case CInt(BusinessObjects.Util.InvoiceType.DebitInvoice)
                     invicoeType = "D"
                 Case Else
                     invicoeType = "I"
@@ -190,7 +190,7 @@ Public Class GeniExport
             Dim transactionDate As Date = grpFirstItem("InvoiceDate")
 
             For Each groupItem In supplierGrps
-                gst = AccountingExportHelper.CalculateGst(_sysArgs, _gstMode, CType(groupItem("TypeId"), InvoiceType), groupItem)
+                gst = AccountingExportHelper.CalculateGst(_sysArgs, _gstMode, CType(groupItem("TypeId"), BusinessObjects.Util.InvoiceType), groupItem)
 
                 ' TRAMT is the gross total, with GST added line by line. For example, lines of
                 ' 10.00 + 1.50 GST and 5.00 + 0.75 GST give TRAMT 17.25 and GST_AMOUNT 2.25.
@@ -250,14 +250,14 @@ Public Class GeniExport
                 End If
                 Dim invicoeType As String
                 Select Case CInt(groupItem("TypeId"))
-                    Case CInt(InvoiceType.Rebate)
+                    Case CInt(BusinessObjects.Util.InvoiceType.CreditInvoice)
                         invicoeType = "C"
-                    Case CInt(InvoiceType.SupplierDebitNote)
+                    Case CInt(BusinessObjects.Util.InvoiceType.DebitInvoice)
                         invicoeType = "D"
                     Case Else
                         invicoeType = "I"
                 End Select
-                gst = AccountingExportHelper.CalculateGst(_sysArgs, _gstMode, CType(groupItem("TypeId"), InvoiceType), groupItem)
+                gst = AccountingExportHelper.CalculateGst(_sysArgs, _gstMode, CType(groupItem("TypeId"), BusinessObjects.Util.InvoiceType), groupItem)
                 Dim lineTotal = CDec(groupItem("Amount"))
                 Dim totalAmount As Decimal = lineTotal + gst
 

@@ -10,9 +10,9 @@ Public Class DespatchASNExportFactory
 
         Select Case ediExportFormatId
 
-            Case EdiExportFormat.EdiExportFormatIndex.B2beXML
+            Case EdiExportFormat.EdiExportFormatIndex.B2BeExport
                 Return New B2beAsnExport(sysArgs)
-            Case EdiExportFormat.EdiExportFormatIndex.TrueCommerceTalleRa
+            Case EdiExportFormat.EdiExportFormatIndex.TrueCommerceExport
                 Return New TrueCommerceASNExport(sysArgs)
             Case Else
                 ' Unmapped format ids get Nothing, so callers must check before exporting.

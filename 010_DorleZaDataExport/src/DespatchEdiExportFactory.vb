@@ -8,19 +8,19 @@ Public Class DespatchEdiExportFactory
                                                  ByVal ediExportFormatId As Integer) As IDespatchEdiExport
         Select Case CType(ediExportFormatId,
                           BusinessObjects.EdiExportFormat.EdiExportFormatIndex)
-            Case BusinessObjects.EdiExportFormat.EdiExportFormatIndex.MarksGlobal
+            Case BusinessObjects.EdiExportFormat.EdiExportFormatIndex.MarketGardenersedIFileExport
                 Return New MgEdiExport(sysArgs)
-            Case BusinessObjects.EdiExportFormat.EdiExportFormatIndex.SyviVik
+            Case BusinessObjects.EdiExportFormat.EdiExportFormatIndex.SyviVikedIExport
                 Return New SyviVikEdiExport(sysArgs)
-            Case BusinessObjects.EdiExportFormat.EdiExportFormatIndex.SmartFresh
+            Case BusinessObjects.EdiExportFormat.EdiExportFormatIndex.SFedIExport
                 Return New SmartFreshEdiExport(sysArgs)
-            Case BusinessObjects.EdiExportFormat.EdiExportFormatIndex.JohnsonsProduce
+            Case BusinessObjects.EdiExportFormat.EdiExportFormatIndex.JPExports
                 Return New JPEdiExport(sysArgs)
-            Case BusinessObjects.EdiExportFormat.EdiExportFormatIndex.B2Be
+            Case BusinessObjects.EdiExportFormat.EdiExportFormatIndex.B2BeExport
                 Return New B2beEdiExport(sysArgs)
-            Case BusinessObjects.EdiExportFormat.EdiExportFormatIndex.TrueCommerce
+            Case BusinessObjects.EdiExportFormat.EdiExportFormatIndex.TrueCommerceExport
                 Return New TrueCommerceEdiExport(sysArgs)
-            Case BusinessObjects.EdiExportFormat.EdiExportFormatIndex.PrilaVik
+            Case BusinessObjects.EdiExportFormat.EdiExportFormatIndex.PrilaVikOrderExport
                 Return New PrilaVikEdiExport(sysArgs)
             ' Any number with no matching enum member ends here, since the cast accepts it without
             ' checking. Callers must test for Nothing before exporting.

@@ -9,7 +9,7 @@ Public Class DespatchPOAExportFactory
     Public Shared Function FetchExporterInstance(ByVal sysArgs As ISystemArguments, ByVal ediExportFormatId As Integer) As IDespatchPOAExport
 
         Select Case CType(ediExportFormatId, BusinessObjects.EdiExportFormat.EdiExportFormatIndex)
-            Case BusinessObjects.EdiExportFormat.EdiExportFormatIndex.B2bePurchaseOrderAmend
+            Case BusinessObjects.EdiExportFormat.EdiExportFormatIndex.B2BeExport
                 Return New B2bePOAExport(sysArgs)
             Case Else
                 Return Nothing

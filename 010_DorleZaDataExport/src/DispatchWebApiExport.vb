@@ -112,7 +112,7 @@ Public Class DispatchWebApiExport
                 }
             }
 
-            Dim webApiRequest = WebApiRequestHandler.GetWebApiRequest(apiHelper, Despatch.Order.Facility.FacilityCode, transferNo)
+            Dim webApiRequest = WebApiRequestHandler.GetWebApiRequest(apiHelper, Despatch.Order.Facility.FacilityCode, transferNo, "")
 
             ' An existing request is updated only when its Reference equals transferNo, including
             ' any site-code prefix added above.
@@ -126,9 +126,9 @@ Public Class DispatchWebApiExport
                     'do nothing as no reference to a request was found.
                     methodResult = New MethodResult(IMethodResult.MethodResultStatus.Success)
                 ElseIf Despatch.Order.OrderTypeId = 3 Then
-                    methodResult = WebApiRequestHandler.SendRequest(apiHelper, RequestType.ReturnToMarketer, RequestStatus.NotProcessed, Despatch.Order.Facility.FacilityCode, transferNo, postJson)
+                    methodResult = WebApiRequestHandler.SendRequest(apiHelper, RequestType.SaleAndTransfer, RequestStatus.SentToSite, Despatch.Order.Facility.FacilityCode, transferNo, postJson)
                 ElseIf Despatch.Order.Facility.EnableSiteToSiteTransfers Then
-                    methodResult = WebApiRequestHandler.SendRequest(apiHelper, RequestType.SiteTransfer, RequestStatus.NotProcessed, Despatch.Order.Facility.FacilityCode, transferNo, postJson)
+                    methodResult = WebApiRequestHandler.SendRequest(apiHelper, RequestType.Transfer, RequestStatus.SentToSite, Despatch.Order.Facility.FacilityCode, transferNo, postJson)
                 Else
                     methodResult = New MethodResult(IMethodResult.MethodResultStatus.Success)
                 End If

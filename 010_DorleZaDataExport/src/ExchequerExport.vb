@@ -138,7 +138,7 @@ Public Class ExchequerExport
                         ' The line query returns GstAmount as a zero placeholder. It must be
                         ' filled here before the totals below are summed, or the header GST would
                         ' be zero.
-                        row("GstAmount") = AccountingExportHelper.CalculateGst(_sysArgs, _gstMode, BusinessObjects.Util.InvoiceType.SalesCredit, row)
+                        row("GstAmount") = AccountingExportHelper.CalculateGst(_sysArgs, _gstMode, BusinessObjects.Util.InvoiceType.CreditInvoice, row)
                     Next
                     ' Header totals come from the lines: lines of 10.000 and 5.500 with GST 1.500
                     ' and 0.825 give net 15.500, GST 2.325 and gross 17.825, all written with
@@ -213,7 +213,7 @@ Public Class ExchequerExport
                 creditLines = GetCreditLines(CInt(credit("CreditNoteID")))
                 If creditLines IsNot Nothing AndAlso creditLines.Rows.Count >= 1 Then
                     For Each row As DataRow In creditLines.Rows
-                        row("GstAmount") = AccountingExportHelper.CalculateGst(_sysArgs, _gstMode, BusinessObjects.Util.InvoiceType.SalesCredit, row)
+                        row("GstAmount") = AccountingExportHelper.CalculateGst(_sysArgs, _gstMode, BusinessObjects.Util.InvoiceType.CreditInvoice, row)
                     Next
                     netTotal = (From x In creditLines.AsEnumerable() Select CDec(x("Amount"))).Sum
                     gstTotal = (From x In creditLines.AsEnumerable() Select CDec(x("GstAmount"))).Sum
@@ -264,7 +264,7 @@ Public Class ExchequerExport
                 debitLines = GetDebitLines(CInt(debit("DebitNoteID")))
                 If debitLines IsNot Nothing AndAlso debitLines.Rows.Count >= 1 Then
                     For Each row As DataRow In debitLines.Rows
-                        row("GstAmount") = AccountingExportHelper.CalculateGst(_sysArgs, _gstMode, BusinessObjects.Util.InvoiceType.SalesCredit, row)
+                        row("GstAmount") = AccountingExportHelper.CalculateGst(_sysArgs, _gstMode, BusinessObjects.Util.InvoiceType.CreditInvoice, row)
                     Next
                     netTotal = (From x In debitLines.AsEnumerable() Select CDec(x("Amount"))).Sum
                     gstTotal = (From x In debitLines.AsEnumerable() Select CDec(x("GstAmount"))).Sum

@@ -71,7 +71,7 @@ Public Class FreshShiftProductionDataFetch
             If Not String.IsNullOrEmpty(args.VarietyCode) Then .VarietyCode = args.VarietyCode
         End With
 
-        Return (New vw_FreshShiftInwardsData(_sysArgs)).ListAsExportDataTable(filterArgs)
+        Return (New vw_FreshShiftInwardsData(_sysArgs, Nothing)).ListAsExportDataTable(filterArgs)
 
     End Function
 
@@ -87,7 +87,7 @@ Public Class FreshShiftProductionDataFetch
             .FilterParameters.Add(New FilterParameter("vw_FreshShiftWasteData", "CreatedDateTime", DbType.Date, args.EndDate, "<", "CreatedDateTimeEnd"))
         End With
 
-        Return (New vw_FreshShiftWasteData(_sysArgs)).ListAsExportDataTable(filterArgs)
+        Return (New vw_FreshShiftWasteData(_sysArgs, Nothing)).ListAsExportDataTable(filterArgs)
 
     End Function
 
@@ -109,7 +109,7 @@ Public Class FreshShiftProductionDataFetch
             .FilterParameters.Add(New FilterParameter("vw_FreshShiftProductionData", "PackDate", DbType.Date, args.EndDate, "<", "PackDateEnd"))
         End With
 
-        Return (New vw_FreshShiftProductionData(_sysArgs)).ListAsExportDataTable(filterArgs)
+        Return (New vw_FreshShiftProductionData(_sysArgs, Nothing)).ListAsExportDataTable(filterArgs)
 
     End Function
 

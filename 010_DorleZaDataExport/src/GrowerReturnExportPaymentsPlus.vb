@@ -65,7 +65,7 @@ Public Class GrowerReturnExportPaymentsPlus
     Private Function FetchExportData() As DataTable
 
         ' No filter is passed, so the view alone decides which returns are included.
-        Return New vw_GrowerReturnExportPaymentsPlus(_sysArgs).ListAsDataTable(Nothing)
+        Return New vw_GrowerReturnExportPaymentsPlus(_sysArgs, Nothing).ListAsDataTable(Nothing)
 
     End Function
 

@@ -137,12 +137,12 @@ Public Class ZambionExport
 
     Private Function FetchPayrollData() As DataTable
         Dim payrollDt = New DataTable()
-        Dim dt = New vw_ZambionPayrollExport(_sysArgs).ListAsDataTableForExport(FetchArgs)
+        Dim dt = New vw_ZambionPayrollExport(_sysArgs, Nothing).ListAsDataTableForExport(FetchArgs)
         If dt Is Nothing OrElse dt.Rows.Count = 0 Then
             Return dt
         End If
 
-        Dim dt1 = New vw_ZambionPayrollExport(_sysArgs).ListAsDataTable(FetchArgs)
+        Dim dt1 = New vw_ZambionPayrollExport(_sysArgs, Nothing).ListAsDataTable(FetchArgs)
 
         ' Pack ids come from a second query on the same filter, not from dt. Distinct passes
         ' each pack to ExportPacksToPayroll once. The ids are read again from the copy when
@@ -395,7 +395,7 @@ Public Class MontageExport
 
     Private Function FetchPayrollData(deletedPacks As Boolean) As DataTable
         Dim payrollDt = New DataTable()
-        Dim dt = New vw_MontagePayrollExport(_sysArgs).ListAsDataTable(FetchArgs(deletedPacks))
+        Dim dt = New vw_MontagePayrollExport(_sysArgs, Nothing).ListAsDataTable(FetchArgs(deletedPacks))
         If dt Is Nothing OrElse dt.Rows.Count = 0 Then
             Return dt
         End If

@@ -50,7 +50,7 @@ Public Class JPEdiExport
 
             'Get the export format for JP
             Dim format As New EdiExportFormat(_sysArgs)
-            If format.OpenRecord(EdiExportFormat.AddressFormats.JP).Result <> IMethodResult.MethodResultStatus.Success Then
+            If format.OpenRecord(EdiExportFormat.EdiExportFormatIndex.JPExports).Result <> IMethodResult.MethodResultStatus.Success Then
                 Throw New Exception("Error opening EDI Export Format for JP.")
             End If
             With format
@@ -110,7 +110,7 @@ Public Class JPEdiExport
 
             'Get the export format for JP
             Dim format As New EdiExportFormat(_sysArgs)
-            If format.OpenRecord(EdiExportFormat.AddressFormats.JP).Result <> IMethodResult.MethodResultStatus.Success Then
+            If format.OpenRecord(EdiExportFormat.EdiExportFormatIndex.JPExports).Result <> IMethodResult.MethodResultStatus.Success Then
                 Throw New Exception("Error opening EDI Export Format for JP.")
             End If
 
@@ -191,7 +191,7 @@ Public Class JPEdiExport
         ' formats are left out.
         Return New List(Of IFilterParameter) From {
             New FilterParameter(ViewName, "DespatchID", DbType.Int32, despatchId),
-            New FilterParameter(ViewName, "EdiExportFormatId", DbType.Int32, EdiExportFormat.AddressFormats.JP, "=")
+            New FilterParameter(ViewName, "EdiExportFormatId", DbType.Int32, EdiExportFormat.EdiExportFormatIndex.JPExports, "=")
         }
     End Function
 

@@ -66,7 +66,7 @@ Public Class MgEdiExport
             Dim warning As String = ""
             Dim ediExport As New EdiExportFormat(_sysArgs)
 
-            If ediExport.OpenRecord(EdiExportFormatIndex.MgEdiExport).Result <> MethodResultStatus.Success Then
+            If ediExport.OpenRecord(EdiExportFormat.EdiExportFormatIndex.MarketGardenersedIFileExport).Result <> MethodResultStatus.Success Then
                 Throw New Exception("Error opening EDI Export Format for MG.")
             End If
 
@@ -127,7 +127,7 @@ Public Class MgEdiExport
 
             ' The format record is read on every call, so changes to the FTP settings take effect
             ' without rebuilding this object.
-            If ediExport.OpenRecord(EdiExportFormatIndex.MgEdiExport).Result <> MethodResultStatus.Success Then
+            If ediExport.OpenRecord(EdiExportFormat.EdiExportFormatIndex.MarketGardenersedIFileExport).Result <> MethodResultStatus.Success Then
                 Throw New Exception("Error opening EDI Export Format for MG.")
             End If
 
@@ -332,14 +332,14 @@ Public Class MgEdiExport
         End If
 
         Select Case CType(dr("EdiReportingUnitId"), EdiReportingUnit.EdiReportingUnitIndex)
-            Case EdiReportingUnit.EdiReportingUnitIndex.Weight
+            Case EdiReportingUnit.EdiReportingUnitIndex.KGs
                 ' Weight is rounded to three places under the same midpoint-to-even rule.
                 weight = Math.Round(dr.NzDec("Weight"), 3)
 
-            Case EdiReportingUnit.EdiReportingUnitIndex.Pallets
+            Case EdiReportingUnit.EdiReportingUnitIndex.Count
                 count = dr.NzInt("Count")
 
-            Case EdiReportingUnit.EdiReportingUnitIndex.Both
+            Case EdiReportingUnit.EdiReportingUnitIndex.KGsandCount
                 count = dr.NzInt("Count")
                 weight = Math.Round(dr.NzDec("Weight"), 3)
 

@@ -56,7 +56,7 @@ Public Class MyobAccountRightExport
 
 			Select Case CInt(entity.ElementAtOrDefault(0)("TypeId"))
 
-				Case ImportExportTypes.AccountReceivable
+				Case BusinessObjects.Util.InvoiceType.SalesInvoice
 					Dim invoiceData As DataTable = FetchData(exportData)
 					If invoiceData.Rows.Count = 0 Then Return New MethodResult(IMethodResult.MethodResultStatus.FailedValidation,
 						"There was no data returned for the selected invoices, for the selected Accounting System: MYOB Account Right.")
@@ -65,7 +65,7 @@ Public Class MyobAccountRightExport
 
 					Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
-				Case ImportExportTypes.GrowerPayment
+				Case BusinessObjects.Util.InvoiceType.BuyerCreatedTaxInvoice
 					Dim invoiceData As DataTable = FetchGrowerPaymentData(exportData)
 					If invoiceData.Rows.Count = 0 Then Return New MethodResult(IMethodResult.MethodResultStatus.FailedValidation,
 						"There was no data returned for the selected BCTI, for the selected Accounting System: MYOB Account Right.")
@@ -75,7 +75,7 @@ Public Class MyobAccountRightExport
 					Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
 
-				Case ImportExportTypes.PurchaseOrder
+				Case BusinessObjects.Util.InvoiceType.PurchaseOrderGroup
 					Dim purchaseOrderData As DataTable = FetchPurchaseOrderData(exportData)
 					If purchaseOrderData.Rows.Count = 0 Then Return New MethodResult(IMethodResult.MethodResultStatus.FailedValidation,
 						"There was no data returned for the selected Purchase Order Group.")
@@ -84,7 +84,7 @@ Public Class MyobAccountRightExport
 
 					Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
-				Case ImportExportTypes.Credit
+				Case BusinessObjects.Util.InvoiceType.CreditInvoice
 					Dim invoiceData As DataTable = FetchCreditData(exportData)
 					If invoiceData.Rows.Count = 0 Then Return New MethodResult(IMethodResult.MethodResultStatus.FailedValidation,
 						"There was no data returned for the selected invoices, for the selected Accounting System: MYOB Account Right.")
@@ -94,7 +94,7 @@ Public Class MyobAccountRightExport
 					Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
 
-				Case ImportExportTypes.Debit
+				Case BusinessObjects.Util.InvoiceType.DebitInvoice
 					Dim invoiceData As DataTable = FetchDebitData(exportData)
 					If invoiceData.Rows.Count = 0 Then Return New MethodResult(IMethodResult.MethodResultStatus.FailedValidation,
 						"There was no data returned for the selected invoices, for the selected Accounting System: MYOB Account Right.")
@@ -290,12 +290,12 @@ Public Class MyobAccountRightExport
 		' CostTypeCode is not empty. Other rows keep IsCost False and the registry account,
 		' description and tax code defaults.
 		For Each cost In invoiceData.AsEnumerable.GroupBy(Function(g) g("CostTypeCode"))
-			If CInt(cost.ElementAtOrDefault(0)("CostTypeId")) = Business.Crm.CostTypes.ThroughputCostTypes Or Not String.IsNullOrEmpty(cost.Key) Then
+			If CInt(cost.ElementAtOrDefault(0)("CostTypeId")) = CostType.CostTypeIndex.Throughput Or Not String.IsNullOrEmpty(cost.Key) Then
 
 				For Each row In cost
 
 					row("IsCost") = True
-					If CInt(cost.ElementAtOrDefault(0)("CostTypeId")) = CType(Business.Crm.CostTypes.ThroughputCostTypes, Integer) Then
+					If CInt(cost.ElementAtOrDefault(0)("CostTypeId")) = CType(CostType.CostTypeIndex.Throughput, Integer) Then
 						row("Account No") = row("CostTypeCode")
 						row("Description") = row("CostTypeDescription")
 					Else
@@ -311,8 +311,8 @@ Public Class MyobAccountRightExport
 						' column defaults.
 						If gst.ID <= 0 OrElse (CDate(row("InvoiceDate")) > gst.EndDate OrElse CDate(row("InvoiceDate")) < gst.StartDate) Then
 							Dim gstargs As New GSTRate.FilterArguments
-							gstargs.set_StartDate("<", CDate(row("InvoiceDate")))
-							gstargs.set_EndDate(">=", CDate(row("InvoiceDate")))
+							gstargs.StartDate("<") = CDate(row("InvoiceDate"))
+							gstargs.EndDate(">=") = CDate(row("InvoiceDate"))
 							If gst.OpenRecordByFilterArguments(gstargs).Result = IMethodResult.MethodResultStatus.Success Then
 								' Example: Total 200 at Rate 10 gives GstAmount 20.
 								row("GstAmount") = CDec(row("Total")) * (gst.Rate / 100)
@@ -349,17 +349,17 @@ Public Class MyobAccountRightExport
 					' if the cost Tpc is 'per Carton' or per Bin(tipped) then we must muliply Cost rate and Quantity by product size
 					' the user enters per 10 kgs say but exports per 1kg, so need to adjust this. Keep the pieces separate and account for 'per carton' or per Bin(tipped) 
 					' which the user enters per Bin and we then must take kgms per bin at invoice value. Total remains the same in every case
-					Case ChargeMethodTypes.PerCarton, ChargeMethodTypes.PerBin
+					Case ChargeMethod.ChargeMethodIndex.PerUnitPacked, ChargeMethod.ChargeMethodIndex.PerPalletTipped
 						' Rate and quantity are rescaled in opposite directions, so the total
 						' stays the same. Example: 10 cartons at 20.00 with ProductSize 10 become
 						' 100 at 2.00, total 200.00. ProductSize must not be zero, or the decimal
 						' division throws.
 						invoiceRow("Rate") = invoiceRow.NzDec("Rate") / invoiceRow.NzDec("ProductSize")
 						invoiceRow("Quantity") = invoiceRow.NzDec("Quantity") * invoiceRow.NzDec("ProductSize")
-					Case ChargeMethodTypes.PerWeight, ChargeMethodTypes.PerItem
+					Case ChargeMethod.ChargeMethodIndex.PerKgPacked, ChargeMethod.ChargeMethodIndex.PerCountPacked
 						' For per-weight and per-item charges the quantity becomes the weight,
 						' except when payment is per piece.
-						If invoiceRow.NzInt("PaymentMethodId") <> CInt(Business.Crm.PaymentMethods.PerPiece) Then
+						If invoiceRow.NzInt("PaymentMethodId") <> CInt(PaymentMethod.PaymentMethodIndex.Count) Then
 							invoiceRow("Quantity") = invoiceRow.NzDec("Weight")
 						End If
 				End Select
@@ -382,7 +382,7 @@ Public Class MyobAccountRightExport
 		' row. With no throughput rows they stay False and True.
 		Dim i As Integer = invoiceData.Rows.Count - 1
 		While i >= 0
-			If invoiceData.Rows(i).NzInt("CostTypeId") = Business.Crm.CostTypes.ThroughputCostTypes Then
+			If invoiceData.Rows(i).NzInt("CostTypeId") = CostType.CostTypeIndex.Throughput Then
 				AddedThroughputTotal = invoiceData.Rows(i)("GSTApplicable")
 				AddedThroughputShowCostDetails = invoiceData.Rows(i)("ShowCostDetailOnInvoice")
 				invoiceData.Rows.RemoveAt(i)

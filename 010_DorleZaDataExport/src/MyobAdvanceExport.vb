@@ -91,7 +91,7 @@ Public Class MyobAdvanceExport : Implements IAccountingExport
     End Function
 
     Private Function FetchSalesInvoiceExportData(ByVal salesInvoiceIds As IEnumerable(Of Integer)) As DataTable
-        Dim ivle As New vw_InvoiceLinesExport(_sysArgs)
+        Dim ivle As New vw_InvoiceLinesExport(_sysArgs, Nothing)
         Dim args As New vw_InvoiceLinesExport.FilterArguments
         args.Ids("=") = salesInvoiceIds.ToList
         args.TypeId("=") = 1
@@ -113,7 +113,7 @@ Public Class MyobAdvanceExport : Implements IAccountingExport
 
             'divide into two sets ie single invoice records, non single invoice records
             Dim singleInvoiceRecords = From dr As DataRow In dt Where CBool(dr("GenerateSingleSalesInvoice"))
-            Dim nonSiongleInvoiceRecords = dt.AsEnumerable.Except(Of DataRow)(singleInvoiceRecords)
+            Dim nonSiongleInvoiceRecords = dt.AsEnumerable.Except(singleInvoiceRecords)
 
             ' CopyToDataTable throws on an empty sequence, so this check is needed when every row
             ' is flagged for a single invoice.
@@ -152,7 +152,7 @@ Public Class MyobAdvanceExport : Implements IAccountingExport
     ''' Returns the view rows unchanged; no per-order merging is done for grower payments.
     ''' </summary>
     Private Function FetchPurchaseOrderGroupExportData(ByVal purchaseOrderGroupIds As IEnumerable(Of Integer)) As DataTable
-        Dim ivle As New vw_InvoiceLinesExport(_sysArgs)
+        Dim ivle As New vw_InvoiceLinesExport(_sysArgs, Nothing)
         Dim args As New vw_InvoiceLinesExport.FilterArguments
         args.Ids("=") = purchaseOrderGroupIds.ToList
         args.TypeId("=") = 7
@@ -195,7 +195,7 @@ Public Class MyobAdvanceExport : Implements IAccountingExport
                 det.UnitPrice = row.NzDec("UnitPrice")
                 ' Lines with a zero unit price are dropped before the tax totals, so they add
                 ' nothing to either tax line.
-                If det.UnitPrice = 0 Then Continue For
+                If CDec(det.UnitPrice) = 0 Then Continue For
 
                 ' Lids and cartons both map to PACK. Any other unit type leaves UOM unset.
                 Select Case row.NzDec("OrderUnitTypeID")

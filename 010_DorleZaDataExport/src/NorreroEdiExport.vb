@@ -584,7 +584,7 @@ Public Class NorreroEdiExport
     End Function
 
     Private Function EmailConsignmentNote(despatch As Despatch) As IMethodResult
-        Return ReportHelper.EmailConsignmentNote(_sysArgs, despatch, False, ReportHelper.ConsignmentNoteFormatIndex.Standard)
+        Return ReportHelper.EmailConsignmentNote(_sysArgs, despatch, False, ReportHelper.ConsignmentNoteFormatIndex.TransportCompany)
     End Function
 
 #Region " Data Retrieval "

@@ -28,7 +28,7 @@ Public Class PackrunSummaryExport
                 Else
                     args.ProductionRunCodes([Operator].EqualTo) = packrunCodes
                 End If
-                Dim dt As DataTable = New vw_GardeLinPackrunSummaryData(sysArgs).ListAsDataTable(args)
+                Dim dt As DataTable = New vw_GardeLinPackrunSummaryData(sysArgs, Nothing).ListAsDataTable(args)
                 dt.TableName = "PackrunSummaryData"
                 If summaryData Is Nothing Then summaryData = New DataSet()
                 ' The copy keeps the table free of any other DataSet.
@@ -66,7 +66,7 @@ Public Class PackrunSummaryExport
         Else
             mArgs.ProductionRunCodes([Operator].EqualTo) = packrunCodes
         End If
-        Dim mdt As DataTable = New vw_GardeLinPackrunSummaryMarketData(sysArgs).ListAsDataTable(mArgs)
+        Dim mdt As DataTable = New vw_GardeLinPackrunSummaryMarketData(sysArgs, Nothing).ListAsDataTable(mArgs)
         mdt.TableName = "PackrunSummaryMarketExclusionsData"
         Return mdt.Copy
     End Function
@@ -75,7 +75,7 @@ Public Class PackrunSummaryExport
         Dim args As New vw_GardeLinTippedPackrunSummaryData.FilterArguments
         args.PackrunStatusId([Operator].EqualTo) = PackrunStatus.PackrunStatusIndex.Completed
         args.TippedSummaryExportedToGardeLin([Operator].EqualTo) = False
-        Dim dt As DataTable = New vw_GardeLinTippedPackrunSummaryData(sysArgs).ListAsDataTable(args)
+        Dim dt As DataTable = New vw_GardeLinTippedPackrunSummaryData(sysArgs, Nothing).ListAsDataTable(args)
         dt.TableName = "TippedPackrunSummaryData"
         Return dt.Copy
     End Function

@@ -9,7 +9,7 @@ Public Class StockOnHandEDIExportFactory
         ' Both SyviVik formats share one exporter, which picks its columns from the id. Any other
         ' id returns Nothing, so callers must check.
         Select Case CType(ediExportFormatId, BusinessObjects.SohEdiExportFormat.SohEdiExportFormatIndex)
-            Case BusinessObjects.SohEdiExportFormat.SohEdiExportFormatIndex.SyviVik, BusinessObjects.SohEdiExportFormat.SohEdiExportFormatIndex.SyviVikCount
+            Case BusinessObjects.SohEdiExportFormat.SohEdiExportFormatIndex.SyviVik, BusinessObjects.SohEdiExportFormat.SohEdiExportFormatIndex.SyviVikwithCount
                 Return New SyviVikSOHEDIExport(sysArgs)
             Case Else
                 Return Nothing

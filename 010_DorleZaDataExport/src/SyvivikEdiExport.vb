@@ -50,7 +50,7 @@ Public Class SyviVikEdiExport
             Dim errMsg As String = ""
             'Get the export format for SyviVik
             Dim format As New EdiExportFormat(_sysArgs)
-            If format.OpenRecord(EdiExportFormat.AddressFormats.SyviVik).Result <> IMethodResult.MethodResultStatus.Success Then
+            If format.OpenRecord(EdiExportFormat.EdiExportFormatIndex.SyviVikedIExport).Result <> IMethodResult.MethodResultStatus.Success Then
                 Throw New Exception("Error opening EDI Export Format for SyviVik.")
             End If
             With format
@@ -107,7 +107,7 @@ Public Class SyviVikEdiExport
 
             'Get the export format for SyviVik
             Dim format As New EdiExportFormat(_sysArgs)
-            If format.OpenRecord(EdiExportFormat.AddressFormats.SyviVik).Result <> IMethodResult.MethodResultStatus.Success Then
+            If format.OpenRecord(EdiExportFormat.EdiExportFormatIndex.SyviVikedIExport).Result <> IMethodResult.MethodResultStatus.Success Then
                 Throw New Exception("Error opening EDI Export Format for SyviVik.")
             End If
             With format
@@ -195,7 +195,7 @@ Public Class SyviVikEdiExport
         ' partners' formats are left out.
         Return New List(Of IFilterParameter) From {
             New FilterParameter(ViewName, "DespatchID", DbType.Int32, despatchId),
-            New FilterParameter(ViewName, "EdiExportFormatId", DbType.Int32, EdiExportFormat.AddressFormats.SyviVik, "=")
+            New FilterParameter(ViewName, "EdiExportFormatId", DbType.Int32, EdiExportFormat.EdiExportFormatIndex.SyviVikedIExport, "=")
         }
     End Function
 

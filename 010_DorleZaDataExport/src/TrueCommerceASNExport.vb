@@ -394,13 +394,12 @@ Partial Public Class TrueCommerceASNExport
             ' A negative id means the row has no ordered-product order line. The product is then
             ' looked up by id and external code together.
             If OrderedProductOrderLineId < 0 Then
-                If prodBO.OpenRecordWithProperties(Of Product.FilterArguments)(Sub(args)
-                                                                                   args.Id("=") = productId
-                                                                                   args.ExternalProductCode("=") = gtin
-                                                                               End Sub,
-                        "ProductId",
+                Dim prodArgs As New Product.FilterArguments
+                prodArgs.Id("=") = productId
+                prodArgs.ExternalProductCode("=") = gtin
+                If prodBO.OpenRecordWithProperties(prodArgs, {"ProductId",
                         "ProductDescription",
-                        "ExternalProductCode").Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Throw New Exception(String.Format("Unable to open product record with product code: {0}", gtin))
+                        "ExternalProductCode"}).Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Throw New Exception(String.Format("Unable to open product record with product code: {0}", gtin))
             End If
 
             Dim reg = Registry.AppReg(_sysArgs)
@@ -414,9 +413,9 @@ Partial Public Class TrueCommerceASNExport
 
                     Dim prodToOrderProdBo As New ProductToOrderProduct(_sysArgs)
 
-                    If prodToOrderProdBo.OpenRecordWithProperties(Of ProductToOrderProduct.FilterArguments)(Sub(args)
-                                                                                                                args.ProductId("=") = prodBO.ID
-                                                                                                            End Sub, "OrderProductId").Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
+                    Dim prodToOrderProdArgs As New ProductToOrderProduct.FilterArguments
+                    prodToOrderProdArgs.ProductId("=") = prodBO.ID
+                    If prodToOrderProdBo.OpenRecordWithProperties(prodToOrderProdArgs, {"OrderProductId"}).Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
                         If prodBO.OpenRecord(prodToOrderProdBo.OrderProductId).Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Throw New Exception(String.Format("Unable to open product record with product code: {0}", gtin))
                     End If
 
@@ -448,11 +447,11 @@ Partial Public Class TrueCommerceASNExport
 
                 customerGroupProductDefinitionBO = New CustomerGroupProductDefinition(_sysArgs)
 
-                If customerGroupProductDefinitionBO.OpenRecordWithProperties(Of CustomerGroupProductDefinition.FilterArguments)(Sub(args)
-                                                                                                                                   args.CustomerGroupId("=") = customerGroupId
-                                                                                                                                   args.ProductId("=") = prodBO.ID
-                                                                                                                               End Sub, "CustomerProductNumber",
-                        "CustomerProductDescription").Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
+                Dim cgpdArgs As New CustomerGroupProductDefinition.FilterArguments
+                cgpdArgs.CustomerGroupId("=") = customerGroupId
+                cgpdArgs.ProductId("=") = prodBO.ID
+                If customerGroupProductDefinitionBO.OpenRecordWithProperties(cgpdArgs, {"CustomerProductNumber",
+                        "CustomerProductDescription"}).Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
 
                     ' A customer definition with an empty number is ignored for the description as
                     ' well, so the code and the description come from the same record.
@@ -511,10 +510,10 @@ Partial Public Class TrueCommerceASNExport
 
             ' The product must open with both the id and the external code matching. Otherwise the
             ' exception is not caught here and the export returns an Exception result.
-            If prod.OpenRecordWithProperties(Of Product.FilterArguments)(Sub(args)
-                                                                             args.Id("=") = prodId
-                                                                             args.ExternalProductCode("=") = product
-                                                                         End Sub, "ProductId", "ExternalProductCode").Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Throw New Exception(String.Format("Unable to open product record with product code: {0}", product))
+            Dim prodArgs As New Product.FilterArguments
+            prodArgs.Id("=") = prodId
+            prodArgs.ExternalProductCode("=") = product
+            If prod.OpenRecordWithProperties(prodArgs, {"ProductId", "ExternalProductCode"}).Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Throw New Exception(String.Format("Unable to open product record with product code: {0}", product))
 
             ' A product with no record for this pallet type adds nothing to the total and does not
             ' fail the export.
@@ -1243,6 +1242,27 @@ Partial Public Class TrueCommerceASNExport
             Return New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
             Return New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Exception, ex.Message)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' The ASN file as a stream for a mail attachment; Nothing after any failure, which is shown.
+    ''' </summary>
+    Public Function CreateASNFile(despatchId As Integer) As Tuple(Of System.IO.Stream, String, String) Implements IDespatchASNExport.CreateASNFile
+        Try
+            Dim errMsg As String = ""
+            InitializeEDI(despatchId)
+            Dim xmlDs As DataSet = FetchAsnExportData(errMsg)
+            If xmlDs Is Nothing Then Throw New Exception(errMsg)
+            SetFileNameFromDespatchId(despatchId)
+
+            Dim stream As New System.IO.MemoryStream()
+            CreateASNXmlFile(xmlDs).Save(stream)
+            stream.Position = 0
+            Return New Tuple(Of System.IO.Stream, String, String)(stream, _fileName, "text/xml")
+        Catch ex As Exception
+            _sysArgs.ShowErr(Me, ex.Message)
+            Return Nothing
         End Try
     End Function
 

@@ -416,7 +416,7 @@ Public Class TrueCommerceEdiExport
                 Dim prodArgs As New Product.FilterArguments
                 prodArgs.Id = CInt(r("ProductId"))
                 prodArgs.ExternalProductCode = CType(r("VendorPart"), String)
-                prod.OpenRecordWithProperties(prodArgs, New String() {NameOf(prod.ProductId)})
+                prod.OpenRecordWithProperties(prodArgs, New String() {Product.FieldNames.ProductId})
 
                 'See if we have moved this BR to an other Product on the Order
                 Dim prodToOpOrderProdArgs As New ProductToOrderProduct.FilterArguments
@@ -617,7 +617,7 @@ Public Class TrueCommerceEdiExport
         Return xmlDoc
     End Function
 
-    Private Sub AppendChildElement(ByRef xmlDoc As XmlDocument, parent As XmlElement, elementName As String, innerText As String, required As Boolean)
+    Private Overloads Sub AppendChildElement(ByRef xmlDoc As XmlDocument, parent As XmlElement, elementName As String, innerText As String, required As Boolean)
         Dim eln As XmlElement = xmlDoc.CreateElement(elementName)
         ' An empty or null value still produces an empty element, so every field tag is always
         ' present in the output.

@@ -60,7 +60,7 @@ Public Class XeroExport
     End Function
 
     Private Sub CreateDailyChargeCsv(serviceInvoiceIds As IEnumerable(Of Integer))
-        Dim sic As New vw_ServiceInvoiceXeroExport(_sysArgs)
+        Dim sic As New vw_ServiceInvoiceXeroExport(_sysArgs, Nothing)
         Dim args As New vw_ServiceInvoiceXeroExport.FilterArguments
         args.ServiceInvoiceIds("=") = serviceInvoiceIds
         Try
@@ -87,7 +87,7 @@ Public Class XeroExport
             filename = $"INV_{Now:yyyyMMddHHmmss}.csv"
             Return FetchFenmeBexExportData(ids)
         Else
-            Dim invoiceData As New vw_InvoiceLinesExportBcti(_sysArgs)
+            Dim invoiceData As New vw_InvoiceLinesExportBcti(_sysArgs, Nothing)
             saleDt.Merge(invoiceData.FetchSaleInvociesForExport(ids))
             saleDt.Merge(invoiceData.FetchCostInvociesForExport(ids))
 
@@ -101,12 +101,12 @@ Public Class XeroExport
     Private Function FetchFenmeBexExportData(ids As List(Of Integer)) As DataTable
 
         Dim prod As New Product(_sysArgs)
-        Dim invoiceData As New vw_InvoiceLinesExport(_sysArgs)
+        Dim invoiceData As New vw_InvoiceLinesExport(_sysArgs, Nothing)
         Dim args As New vw_InvoiceLinesExport.FilterArguments
         args.Ids("=") = ids
         ' Payment invoices are excluded here because GetBCTIData supplies them; lines priced at
         ' zero or below are skipped.
-        args.TypeId("<>") = BusinessObjects.Util.InvoiceType.Payment_Invoice
+        args.TypeId("<>") = BusinessObjects.Util.InvoiceType.BuyerCreatedTaxInvoice
         args.UnitPrice(">") = 0
 
         Dim saleDt = invoiceData.ListAsDataTable(args, False)
@@ -179,14 +179,14 @@ Public Class XeroExport
             If grp(0)("GSTApplicable") Then newRow("*TaxType") = "GST"
 
             Select Case grp.Key.Type
-                Case BusinessObjects.Util.InvoiceType.Debit_Note
+                Case BusinessObjects.Util.InvoiceType.SalesInvoice
                     newRow("*InvoiceDate") = CDate(grp(0)("OrderDate")).ToShortDateString
                     newRow("*DueDate") = CDate(grp(0)("OrderDate")).ToShortDateString
                     ' Keeps the text before the first "/", e.g. "1234/2" becomes "INV-1234". A
                     ' number with no "/" makes Substring throw.
                     newRow("*InvoiceNumber") = $"INV-{CStr(grp(0)("InvoiceNumber")).Substring(0, CStr(grp(0)("InvoiceNumber")).IndexOf("/"))}"
                     newRow("*Description") = grp(0)("VarietyDescription")
-                Case BusinessObjects.Util.InvoiceType.Credit_Note
+                Case BusinessObjects.Util.InvoiceType.CreditInvoice
                     Dim credit As New CreditNote
                     credit.OpenRecord(grp(0)("Id"))
                     Dim nextWeek = credit.Order.OrderDate
@@ -195,7 +195,7 @@ Public Class XeroExport
                     ' Removes every "/", e.g. "1234/2" becomes "INVCRE-12342".
                     newRow("*InvoiceNumber") = $"INVCRE-{CStr(grp(0)("InvoiceNumber")).Replace("/", "")}"
                     newRow("*Description") = grp(0)("VarietyDescription")
-                Case BusinessObjects.Util.InvoiceType.Charge
+                Case BusinessObjects.Util.InvoiceType.DebitInvoice
                     Dim Charge As New DebitNote
                     Charge.OpenRecord(grp(0)("Id"))
                     Dim nextWeek = Charge.Order.OrderDate
@@ -203,7 +203,7 @@ Public Class XeroExport
                     newRow("*DueDate") = nextWeek.ToShortDateString
                     newRow("*InvoiceNumber") = $"INVDEB-{CStr(grp(0)("InvoiceNumber")).Replace("/", "")}"
                     newRow("*Description") = grp(0)("VarietyDescription")
-                Case BusinessObjects.Util.InvoiceType.Payment_Invoice
+                Case BusinessObjects.Util.InvoiceType.BuyerCreatedTaxInvoice
                     newRow("*InvoiceNumber") = $"RCTI-{CStr(grp(0)("InvoiceNumber"))}"
                     newRow("*InvoiceDate") = CDate(grp(0)("InvoiceDate")).ToShortDateString
                     newRow("*DueDate") = CDate(grp(0)("InvoiceDate")).ToShortDateString
@@ -226,7 +226,7 @@ Public Class XeroExport
     End Function
 
     Private Function GetBCTIData(ids As List(Of Integer)) As DataTable
-        Dim bcti As New vw_BctiReport(_sysArgs)
+        Dim bcti As New vw_BctiReport(_sysArgs, Nothing)
         Dim args As New vw_BctiReport.FilterArguments
         args.PaymentInvoiceIds("=") = ids
 
@@ -240,7 +240,7 @@ Public Class XeroExport
         bctiDt.Columns.Add(New DataColumn("GSTApplicable", GetType(Boolean)) With {.DefaultValue = False})
         bctiDt.Columns.Add(New DataColumn("InvoiceNumber", GetType(String)) With {.DefaultValue = ""})
         bctiDt.Columns.Add(New DataColumn("InvoiceDate", GetType(Date)) With {.DefaultValue = Torvovia.Interfaces.Constants.EmptyDateValue})
-        bctiDt.Columns.Add(New DataColumn("TypeId", GetType(Integer)) With {.DefaultValue = BusinessObjects.Util.InvoiceType.Payment_Invoice})
+        bctiDt.Columns.Add(New DataColumn("TypeId", GetType(Integer)) With {.DefaultValue = BusinessObjects.Util.InvoiceType.BuyerCreatedTaxInvoice})
         bctiDt.Columns.Add(New DataColumn("IsSale", GetType(Boolean)) With {.DefaultValue = True})
         For Each grp In bctiDt.AsEnumerable.GroupBy(Function(g) g("PaymentInvoiceId"))
 
@@ -256,9 +256,9 @@ Public Class XeroExport
             Next
         Next
 
-        Dim costDt = New vw_PaymentInvoiceCosts(_sysArgs).ListAsDataTable(costArgs)
+        Dim costDt = New vw_PaymentInvoiceCosts(_sysArgs, Nothing).ListAsDataTable(costArgs)
         costDt.Columns.Add(New DataColumn("costLineGSTApplicable", GetType(Boolean)) With {.DefaultValue = False})
-        costDt.Columns.Add(New DataColumn("TypeId", GetType(Integer)) With {.DefaultValue = BusinessObjects.Util.InvoiceType.Payment_Invoice})
+        costDt.Columns.Add(New DataColumn("TypeId", GetType(Integer)) With {.DefaultValue = BusinessObjects.Util.InvoiceType.BuyerCreatedTaxInvoice})
         costDt.Columns.Add(New DataColumn("IsSale", GetType(Boolean)) With {.DefaultValue = False})
 
         For Each row In costDt.Rows

@@ -51,7 +51,7 @@ Public Class XeroPPExport
     Private Function GetPackrunInvoiceData(invoiceIds As IEnumerable(Of Integer)) As DataTable
         Dim filters As New vw_ServiceInvoiceReport.FilterArguments
         filters.ServiceInvoiceIds("=") = invoiceIds.ToList()
-        Return New vw_ServiceInvoiceReport(_sysArgs).ListAsDataTableForXeroPPExport(filters)
+        Return New vw_ServiceInvoiceReport(_sysArgs, Nothing).ListAsDataTableForXeroPPExport(filters)
     End Function
 
     ''' <summary>

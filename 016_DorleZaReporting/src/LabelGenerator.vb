@@ -635,6 +635,35 @@ Public Class LabelGenerator
 
 #End Region
 
+#Region "PrintInnerLabels"
+    ''' <summary>
+    ''' A pack job's inner labels: the label type's layout, quantity times, with the job's packrun and
+    ''' today's date on the label fields (see PrintCustomerLabels).
+    ''' </summary>
+    Public Shared Function PrintInnerLabels(sysArgs As ISystemArguments, labelTypeId As Integer, printerId As Integer, quantity As Integer, packJobId As Integer) As IMethodResult
+        Dim job As New PackJob(sysArgs)
+        Dim result = job.OpenRecord(packJobId)
+        If result.Result <> IMethodResult.MethodResultStatus.Successful Then Return result
+        Dim run As New Packrun(sysArgs)
+        run.OpenRecord(job.PackrunId)
+        Return PrintCustomerLabels(sysArgs, labelTypeId, printerId, quantity, New CustomerLabelAdditionalFields With {
+            .PackedOnDate = Today, .BestBeforeDate = Torvovia.Interfaces.Constants.EmptyDateValue, .Packrun = run.DescriptionField})
+    End Function
+#End Region
+
+#Region "PrintPackLabels"
+    ''' <summary>
+    ''' A pack job's pack labels in the label type's layout (CreateLabel). The base label format and
+    ''' type that the caller hands on are for pallet cards, which CreateLabel does not print.
+    ''' </summary>
+    Public Shared Function PrintPackLabels(sysArgs As ISystemArguments, labelTypeId As Integer, printer As Printer, packIds As List(Of Integer), packJobId As Integer, baseLabelFormatId As Integer, baseLabelType As Integer) As IMethodResult
+        Dim labelType As New LabelType(sysArgs)
+        Dim result = labelType.OpenRecord(labelTypeId)
+        If result.Result <> IMethodResult.MethodResultStatus.Successful Then Return result
+        Return CreateLabel(packIds, printer, sysArgs, labelType:=labelType)
+    End Function
+#End Region
+
 #Region "PrintCustomerLabels"
     Public Shared Function PrintCustomerLabels(sysArgs As ISystemArguments, labelTypeId As Integer, printerId As Integer, quantity As Integer, additionalFields As CustomerLabelAdditionalFields) As IMethodResult
 

@@ -1,8 +1,13 @@
 <Serializable>
 Public Class WebServiceResult
     ''' <summary>
-    ''' With no parameterless constructor, every instance has a message. If isError is omitted,
-    ''' it is False.
+    ''' The parameterless constructor is the XML serializer's (the .asmx service returns this type).
+    ''' </summary>
+    Public Sub New()
+    End Sub
+
+    ''' <summary>
+    ''' If isError is omitted, it is False.
     ''' </summary>
     Public Sub New(message As String, Optional isError As Boolean = False)
         Me.IsError = isError

@@ -135,7 +135,7 @@ Public Class DespatchPalletSummary
 
         Public Overloads Property ConcurTimeStamp(Optional ByVal arithOperator As String = "=") As [Byte]()
             Get
-                Return Me.GetFilterValue(Of [Byte]())(TABLE_NAME, "ConcurTimeStamp", Nothing)
+                Return Me.GetFilterValue(Of [Byte]())(TABLE_NAME, "ConcurTimeStamp")
             End Get
             Set(ByVal value As [Byte]())
                 SetFilter(TABLE_NAME, "ConcurTimeStamp", DbType.Binary, value, arithOperator)

@@ -1446,7 +1446,7 @@ Public Class MasterPurchaseOrderHandlingUnitSummary
 
         Public Overloads Property ConcurTimeStamp(Optional ByVal arithOperator As String = "=") As Byte()
             Get
-                Return GetFilterValue(Of Byte())(TABLE_NAME, "ConcurTimeStamp", Nothing)
+                Return GetFilterValue(Of Byte())(TABLE_NAME, "ConcurTimeStamp")
             End Get
             Set(value As Byte())
                 SetFilter(TABLE_NAME, "ConcurTimeStamp", DbType.Binary, value, arithOperator)

@@ -1188,7 +1188,7 @@ Public Class OperationalCostGroup
 
 		Public Property ConcurTimeStamp(Optional ByVal arithOperator As String = "=") As Byte()
 			Get
-				Return Me.GetFilterValue(Of Byte())(OperationalCostGroup.TABLE_NAME, "ConcurTimeStamp", Nothing)
+				Return Me.GetFilterValue(Of Byte())(OperationalCostGroup.TABLE_NAME, "ConcurTimeStamp")
 			End Get
 			Set(ByVal value As Byte())
 				SetFilter(OperationalCostGroup.TABLE_NAME, "ConcurTimeStamp", DbType.Binary, value, arithOperator)

@@ -2399,7 +2399,7 @@ Public Class PaymentPoolSupplierCostLine
 #Region " ConcurTimeStamp Property "
         Public Property ConcurTimeStamp(Optional ByVal arithOperator As String = "=") As Byte()
             Get
-                Return GetFilterValue(Of Byte())(TABLE_NAME, "ConcurTimeStamp", Nothing)
+                Return GetFilterValue(Of Byte())(TABLE_NAME, "ConcurTimeStamp")
             End Get
             Set(ByVal Value As Byte())
                 SetFilter(TABLE_NAME, "ConcurTimeStamp", DbType.Binary, Value, arithOperator)

@@ -415,7 +415,7 @@ Imports System.Runtime.Serialization
 
         Public Property ConcurTimeStamp(Optional ByVal arithOperator As String = "=") As Byte()
             Get
-                Return GetFilterValue(Of Byte())(ProductIssuePallet.TABLE_NAME, "ConcurTimeStamp", Nothing)
+                Return GetFilterValue(Of Byte())(ProductIssuePallet.TABLE_NAME, "ConcurTimeStamp")
             End Get
             Set(ByVal value As Byte())
                 SetFilter(ProductIssuePallet.TABLE_NAME, "ConcurTimeStamp", DbType.Binary, value, arithOperator)

@@ -143,7 +143,7 @@ Public Class ServiceInvoiceTemplateLine
 #Region " ConcurTimeStamp "
         Public Property ConcurTimeStamp(Optional ByVal arithOperator As String = "=") As Byte()
             Get
-                Return GetFilterValue(Of Byte())(TABLE_NAME, "ConcurTimeStamp", Nothing)
+                Return GetFilterValue(Of Byte())(TABLE_NAME, "ConcurTimeStamp")
             End Get
             Set(ByVal value() As Byte)
                 SetFilter(TABLE_NAME, "ConcurTimeStamp", DbType.Binary, value, arithOperator)

@@ -195,7 +195,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "CreditDate", DbType.DateTime, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of DateTime)(TABLE_NAME, "CreditDate", Nothing)
+                Return GetFilterValue(Of DateTime)(TABLE_NAME, "CreditDate")
             End Get
         End Property
 
@@ -211,7 +211,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "OrderID", DbType.Int32, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of Integer)(TABLE_NAME, "OrderID", Nothing)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "OrderID")
             End Get
         End Property
         Public WriteOnly Property OrderIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
@@ -243,7 +243,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "OrderTypeID", DbType.Int32, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of Integer)(TABLE_NAME, "OrderTypeID", Nothing)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "OrderTypeID")
             End Get
         End Property
         Public WriteOnly Property OrderTypeIds(Optional ByVal arithOperator As String = "=") As List(Of Integer)
@@ -257,7 +257,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "PackCount", DbType.Int32, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of Integer)(TABLE_NAME, "PackCount", Nothing)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "PackCount")
             End Get
         End Property
 
@@ -266,7 +266,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "PackQuantity", DbType.Int32, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of Integer)(TABLE_NAME, "PackQuantity", Nothing)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "PackQuantity")
             End Get
         End Property
 
@@ -275,7 +275,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "PricePerUnit", DbType.Decimal, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of Decimal)(TABLE_NAME, "PricePerUnit", Nothing)
+                Return GetFilterValue(Of Decimal)(TABLE_NAME, "PricePerUnit")
             End Get
         End Property
 
@@ -284,7 +284,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "ChargeRate", DbType.Decimal, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of Decimal)(TABLE_NAME, "ChargeRate", Nothing)
+                Return GetFilterValue(Of Decimal)(TABLE_NAME, "ChargeRate")
             End Get
         End Property
 
@@ -293,7 +293,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "Quantity", DbType.Int32, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of Integer)(TABLE_NAME, "Quantity", Nothing)
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "Quantity")
             End Get
         End Property
 
@@ -302,7 +302,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "Total", DbType.Decimal, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of Decimal)(TABLE_NAME, "Total", Nothing)
+                Return GetFilterValue(Of Decimal)(TABLE_NAME, "Total")
             End Get
         End Property
 
@@ -329,7 +329,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "GSTApplicableProduct", DbType.Boolean, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of Boolean)(TABLE_NAME, "GSTApplicableProduct", Nothing)
+                Return GetFilterValue(Of Boolean)(TABLE_NAME, "GSTApplicableProduct")
             End Get
         End Property
 
@@ -338,7 +338,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "OrderDate", DbType.DateTime, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of DateTime)(TABLE_NAME, "OrderDate", Nothing)
+                Return GetFilterValue(Of DateTime)(TABLE_NAME, "OrderDate")
             End Get
         End Property
 
@@ -351,7 +351,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "RequiredDate", DbType.DateTime, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of DateTime)(TABLE_NAME, "RequiredDate", Nothing)
+                Return GetFilterValue(Of DateTime)(TABLE_NAME, "RequiredDate")
             End Get
         End Property
 
@@ -373,7 +373,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "UnitsPerPack", DbType.Double, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of Double)(TABLE_NAME, "UnitsPerPack", Nothing)
+                Return GetFilterValue(Of Double)(TABLE_NAME, "UnitsPerPack")
             End Get
         End Property
 
@@ -391,7 +391,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "TotalPrice", DbType.Decimal, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of Decimal)(TABLE_NAME, "TotalPrice", Nothing)
+                Return GetFilterValue(Of Decimal)(TABLE_NAME, "TotalPrice")
             End Get
         End Property
 
@@ -400,7 +400,7 @@ Public Class vw_CreditNotePalletSummaryWELREVAN
                 SetFilter(TABLE_NAME, "TotalUnits", DbType.Decimal, value, arithOperator)
             End Set
             Get
-                Return GetFilterValue(Of Decimal)(TABLE_NAME, "TotalUnits", Nothing)
+                Return GetFilterValue(Of Decimal)(TABLE_NAME, "TotalUnits")
             End Get
         End Property
 

@@ -325,7 +325,7 @@ Public Class vw_DebitNotePackPalletSummary
         <RadPropertyKey(TABLE_NAME, "DeletedDate")> _
         Public Property DeletedDate(Optional ByVal arithOperator As String = "=") As DateTime
             Get
-                Return GetFilterValue(Of Date)(TABLE_NAME, "DeletedDate", Nothing)
+                Return GetFilterValue(Of Date)(TABLE_NAME, "DeletedDate")
             End Get
             Set(ByVal value As DateTime)
                 SetFilter(TABLE_NAME, "DeletedDate", DbType.DateTime, value, arithOperator)

@@ -315,7 +315,7 @@ Public Class vw_DespatchSalesInvoicePackagingSummary
         ''' <param name="arithOperator">The arithmetic operator that you wish to use. These can be found in the ArithmeticOperator</param>
         Public Property DespatchDate(Optional ByVal arithOperator As String = "=") As Date
             Get
-                Return GetFilterValue(Of Date)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "DespatchDate", Nothing)
+                Return GetFilterValue(Of Date)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "DespatchDate")
             End Get
             Set(value As Date)
                 ' Date values are sent as DbType.DateTime, so the time part of the Date goes with
@@ -340,7 +340,7 @@ Public Class vw_DespatchSalesInvoicePackagingSummary
         ''' <param name="arithOperator">The arithmetic operator that you wish to use. These can be found in the ArithmeticOperator</param>
         Public Property EstimatedArrivalDate(Optional ByVal arithOperator As String = "=") As Date
             Get
-                Return GetFilterValue(Of Date)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "EstimatedArrivalDate", Nothing)
+                Return GetFilterValue(Of Date)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "EstimatedArrivalDate")
             End Get
             Set(value As Date)
                 SetFilter(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "EstimatedArrivalDate", DbType.DateTime, value, arithOperator)
@@ -361,7 +361,7 @@ Public Class vw_DespatchSalesInvoicePackagingSummary
         ''' <param name="arithOperator">The arithmetic operator that you wish to use. These can be found in the ArithmeticOperator</param>
         Public Property PalletSpaces(Optional ByVal arithOperator As String = "=") As Decimal
             Get
-                Return GetFilterValue(Of Decimal)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "PalletSpaces", Nothing)
+                Return GetFilterValue(Of Decimal)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "PalletSpaces")
             End Get
             Set(value As Decimal)
                 ' Decimal columns are sent as DbType.Decimal. The same pairing applies to
@@ -376,7 +376,7 @@ Public Class vw_DespatchSalesInvoicePackagingSummary
         ''' <param name="arithOperator">The arithmetic operator that you wish to use. These can be found in the ArithmeticOperator</param>
         Public Property OrderId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "OrderID", Nothing)
+                Return GetFilterValue(Of Integer)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "OrderID")
             End Get
             Set(value As Integer)
                 SetFilter(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "OrderID", DbType.Int32, value, arithOperator)
@@ -400,7 +400,7 @@ Public Class vw_DespatchSalesInvoicePackagingSummary
         ''' <param name="arithOperator">The arithmetic operator that you wish to use. These can be found in the ArithmeticOperator</param>
         Public Property OrderTypeId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "OrderTypeID", Nothing)
+                Return GetFilterValue(Of Integer)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "OrderTypeID")
             End Get
             Set(value As Integer)
                 SetFilter(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "OrderTypeID", DbType.Int32, value, arithOperator)
@@ -683,7 +683,7 @@ Public Class vw_DespatchSalesInvoicePackagingSummary
         ''' <param name="arithOperator">The arithmetic operator that you wish to use. These can be found in the ArithmeticOperator</param>
         Public Property PackQuantity(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "PackQuantity", Nothing)
+                Return GetFilterValue(Of Integer)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "PackQuantity")
             End Get
             Set(value As Integer)
                 ' PackQuantity is an Integer filter sent as DbType.Int32. Quantity below is
@@ -698,7 +698,7 @@ Public Class vw_DespatchSalesInvoicePackagingSummary
         ''' <param name="arithOperator">The arithmetic operator that you wish to use. These can be found in the ArithmeticOperator</param>
         Public Property Quantity(Optional ByVal arithOperator As String = "=") As Decimal
             Get
-                Return GetFilterValue(Of Decimal)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "Quantity", Nothing)
+                Return GetFilterValue(Of Decimal)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "Quantity")
             End Get
             Set(value As Decimal)
                 SetFilter(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "Quantity", DbType.Decimal, value, arithOperator)
@@ -711,7 +711,7 @@ Public Class vw_DespatchSalesInvoicePackagingSummary
         ''' <param name="arithOperator">The arithmetic operator that you wish to use. These can be found in the ArithmeticOperator</param>
         Public Property UnitPrice(Optional ByVal arithOperator As String = "=") As Decimal
             Get
-                Return GetFilterValue(Of Decimal)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "UnitPrice", Nothing)
+                Return GetFilterValue(Of Decimal)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "UnitPrice")
             End Get
             Set(value As Decimal)
                 SetFilter(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "UnitPrice", DbType.Decimal, value, arithOperator)
@@ -724,7 +724,7 @@ Public Class vw_DespatchSalesInvoicePackagingSummary
         ''' <param name="arithOperator">The arithmetic operator that you wish to use. These can be found in the ArithmeticOperator</param>
         Public Property TotalPrice(Optional ByVal arithOperator As String = "=") As Decimal
             Get
-                Return GetFilterValue(Of Decimal)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "TotalPrice", Nothing)
+                Return GetFilterValue(Of Decimal)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "TotalPrice")
             End Get
             Set(value As Decimal)
                 SetFilter(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "TotalPrice", DbType.Decimal, value, arithOperator)
@@ -802,7 +802,7 @@ Public Class vw_DespatchSalesInvoicePackagingSummary
         ''' <param name="arithOperator">The arithmetic operator that you wish to use. These can be found in the ArithmeticOperator</param>
         Public Property PalletCount(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "PalletCount", Nothing)
+                Return GetFilterValue(Of Integer)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "PalletCount")
             End Get
             Set(value As Integer)
                 SetFilter(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "PalletCount", DbType.Int32, value, arithOperator)
@@ -828,7 +828,7 @@ Public Class vw_DespatchSalesInvoicePackagingSummary
         ''' <param name="arithOperator">The arithmetic operator that you wish to use. These can be found in the ArithmeticOperator</param>
         Public Property GstApplicable(Optional ByVal arithOperator As String = "=") As Boolean
             Get
-                Return GetFilterValue(Of Boolean)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "GSTApplicable", Nothing)
+                Return GetFilterValue(Of Boolean)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "GSTApplicable")
             End Get
             Set(value As Boolean)
                 ' Boolean filters are sent as DbType.Boolean. The getter returns a Boolean, so it
@@ -844,7 +844,7 @@ Public Class vw_DespatchSalesInvoicePackagingSummary
         ''' <param name="arithOperator">The arithmetic operator that you wish to use. These can be found in the ArithmeticOperator</param>
         Public Property FruitPerPack(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "FruitPerPack", Nothing)
+                Return GetFilterValue(Of Integer)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "FruitPerPack")
             End Get
             Set(value As Integer)
                 SetFilter(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "FruitPerPack", DbType.Int32, value, arithOperator)
@@ -857,7 +857,7 @@ Public Class vw_DespatchSalesInvoicePackagingSummary
         ''' <param name="arithOperator">The arithmetic operator that you wish to use. These can be found in the ArithmeticOperator</param>
         Public Property GstApplicableProduct(Optional ByVal arithOperator As String = "=") As Boolean
             Get
-                Return GetFilterValue(Of Boolean)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "GSTApplicableProduct", Nothing)
+                Return GetFilterValue(Of Boolean)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "GSTApplicableProduct")
             End Get
             Set(value As Boolean)
                 SetFilter(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "GSTApplicableProduct", DbType.Boolean, value, arithOperator)
@@ -870,7 +870,7 @@ Public Class vw_DespatchSalesInvoicePackagingSummary
         ''' <param name="arithOperator">The arithmetic operator that you wish to use. These can be found in the ArithmeticOperator</param>
         Public Property Exported(Optional ByVal arithOperator As String = "=") As Boolean
             Get
-                Return GetFilterValue(Of Boolean)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "Exported", Nothing)
+                Return GetFilterValue(Of Boolean)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "Exported")
             End Get
             Set(value As Boolean)
                 SetFilter(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "Exported", DbType.Boolean, value, arithOperator)
@@ -883,7 +883,7 @@ Public Class vw_DespatchSalesInvoicePackagingSummary
         ''' <param name="arithOperator">The arithmetic operator that you wish to use. These can be found in the ArithmeticOperator</param>
         Public Property SalesInvioceId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "SalesInvioceId", Nothing)
+                Return GetFilterValue(Of Integer)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "SalesInvioceId")
             End Get
             Set(value As Integer)
                 SetFilter(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "SalesInvioceId", DbType.Int32, value, arithOperator)
@@ -907,7 +907,7 @@ Public Class vw_DespatchSalesInvoicePackagingSummary
         ''' <param name="arithOperator">The arithmetic operator that you wish to use. These can be found in the ArithmeticOperator</param>
         Public Property SalesInvoiceDate(Optional ByVal arithOperator As String = "=") As Date
             Get
-                Return GetFilterValue(Of Date)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "SalesInvoiceDate", Nothing)
+                Return GetFilterValue(Of Date)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "SalesInvoiceDate")
             End Get
             Set(value As Date)
                 SetFilter(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "SalesInvoiceDate", DbType.DateTime, value, arithOperator)
@@ -928,7 +928,7 @@ Public Class vw_DespatchSalesInvoicePackagingSummary
         ''' <param name="arithOperator">The arithmetic operator that you wish to use. These can be found in the ArithmeticOperator</param>
         Public Property InvoiceEmailed(Optional ByVal arithOperator As String = "=") As Boolean
             Get
-                Return GetFilterValue(Of Boolean)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "InvoiceEmailed", Nothing)
+                Return GetFilterValue(Of Boolean)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "InvoiceEmailed")
             End Get
             Set(value As Boolean)
                 SetFilter(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "InvoiceEmailed", DbType.Boolean, value, arithOperator)
@@ -941,7 +941,7 @@ Public Class vw_DespatchSalesInvoicePackagingSummary
         ''' <param name="arithOperator">The arithmetic operator that you wish to use. These can be found in the ArithmeticOperator</param>
         Public Property PrimaryDespatch(Optional ByVal arithOperator As String = "=") As Boolean
             Get
-                Return GetFilterValue(Of Boolean)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "PrimaryDespatch", Nothing)
+                Return GetFilterValue(Of Boolean)(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "PrimaryDespatch")
             End Get
             Set(value As Boolean)
                 SetFilter(vw_DespatchSalesInvoicePackagingSummary.TABLE_NAME, "PrimaryDespatch", DbType.Boolean, value, arithOperator)

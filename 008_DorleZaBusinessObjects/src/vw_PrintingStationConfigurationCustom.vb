@@ -403,7 +403,7 @@ Public Class vw_PrintingStationConfigurationCustom
         ''' </summary>
         Public Property ProductImage(Optional ByVal arithOperator As String = "=") As Byte()
             Get
-                Return MyBase.GetFilterValue(Of Byte())(TABLE_NAME, "ProductImage", Nothing)
+                Return MyBase.GetFilterValue(Of Byte())(TABLE_NAME, "ProductImage")
             End Get
             Set(ByVal value As Byte())
                 MyBase.SetFilter(TABLE_NAME, "ProductImage", DbType.Binary, value, arithOperator)

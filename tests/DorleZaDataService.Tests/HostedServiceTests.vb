@@ -20,7 +20,7 @@ Public Class HostedServiceTests
                 Assert.Equal(0, start.ExitCode)
             End Using
             Using web As New Net.WebClient
-                Assert.Contains("wsdl:definitions", web.DownloadString("http://127.0.0.1:8080/FreshShiftService.svc?wsdl"))
+                Assert.Contains("<wsdl:operation name=""GetServerDateTime"">", web.DownloadString("http://127.0.0.1:8080/PrintingService.svc?wsdl"))
             End Using
             Dim binding As New BasicHttpBinding With {.SendTimeout = TimeSpan.FromMinutes(3), .ReceiveTimeout = TimeSpan.FromMinutes(3)}
             Dim service = New ChannelFactory(Of DorleZaDataService.IPrintingService)(binding, "http://127.0.0.1:8080/PrintingService.svc").CreateChannel()

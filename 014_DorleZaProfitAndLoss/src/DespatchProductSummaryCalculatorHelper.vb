@@ -14,7 +14,7 @@ Public Class DespatchProductSummaryCalculatorHelper
     Private _handlingUnitCosts As List(Of Tuple(Of Integer, Integer, Decimal)) 'Inwards Receipt Id, Product Id, Cost'
     Private _palletCosts As List(Of Tuple(Of Integer, Integer, Decimal)) 'Inwards Receipt Id, Product Id, Cost'
     Private _sundryData As ILookup(Of Integer, DataRow) 'Inwards Receipt Id'
-    Private _sundryProducts As ILookup(Of Integer, DataRow) 'Product Id'
+    Private _sundryProducts As ILookup(Of Integer, DataRow) 'Inwards Receipt Id'
     Private _storedCostDataLookup As ILookup(Of String, DataRow)
     Private _tippedRecords As Dictionary(Of Integer, List(Of DataRow))
     Private _totalKgsProducedForRuns As Dictionary(Of Integer, Dictionary(Of Integer, Decimal))
@@ -498,8 +498,8 @@ Public Class DespatchProductSummaryCalculatorHelper
         'Get the cost data for the requested purchase order and product'
         Dim costs As New Dictionary(Of Tuple(Of Integer, Integer), Decimal)()
         ' CopyToDataTable throws InvalidOperationException on an empty sequence, so the
-        ' product must have rows in the sundry product data.
-        Dim productData As New DataView(_sundryProducts(productId).CopyToDataTable())
+        ' receipt must have rows in the sundry product data.
+        Dim productData As New DataView(_sundryProducts(inwardsReceiptId).CopyToDataTable())
         ' The LEFT OUTER JOINs to grade and produce give one row per grade and produce pair
         ' for each cost line. Grouping folds those rows back into one entry per line.
         Dim costDataByCostTypeAndLine = _sundryData(inwardsReceiptId).GroupBy(Function(dr As DataRow) New With {Key .CostTypeId = dr.NzInt("SundryCostTypeId"), Key .CostLineId = dr.NzInt("CostLineId")})
@@ -534,12 +534,12 @@ Public Class DespatchProductSummaryCalculatorHelper
                 Dim cost As Decimal = 0D
                 Select Case costLines(0).NzInt("ChargeMethodId")
                     ' Charge method 17 shares by pack count. A total of 120 over counts of 30
-                    ' and 10, with 30 in the first row, gives 120 / 40 * 30 = 90. A zero total
+                    ' and 10, with 30 for this product, gives 120 / 40 * 30 = 90. A zero total
                     ' count leaves the cost at 0.
                     Case 17
                         Dim totalUnitQty As Decimal = filteredData.Sum(Function(x As DataRow) x.NzDec("UnitQuantity"))
                         If totalUnitQty <> 0D Then
-                            cost = (total / totalUnitQty) * filteredData.First().NzDec("UnitQuantity")
+                            cost = (total / totalUnitQty) * filteredData.Where(Function(x As DataRow) x.NzInt("ProductId") = productId).Sum(Function(x As DataRow) x.NzDec("UnitQuantity"))
                         End If
 
                     ' Charge method 15 uses the same share after dividing the total by 100. A
@@ -547,16 +547,16 @@ Public Class DespatchProductSummaryCalculatorHelper
                     Case 15
                         Dim totalUnitQty As Decimal = filteredData.Sum(Function(x As DataRow) x.NzDec("UnitQuantity"))
                         If totalUnitQty <> 0D Then
-                            cost = ((total / 100D) / totalUnitQty) * filteredData.First().NzDec("UnitQuantity")
+                            cost = ((total / 100D) / totalUnitQty) * filteredData.Where(Function(x As DataRow) x.NzInt("ProductId") = productId).Sum(Function(x As DataRow) x.NzDec("UnitQuantity"))
                         End If
 
                     ' Every other charge method shares by weight. A total of 50 over 200 and
-                    ' 300 kg, with 200 kg in the first row, gives 50 / 500 * 200 = 20. A zero
+                    ' 300 kg, with 200 kg for this product, gives 50 / 500 * 200 = 20. A zero
                     ' total weight leaves the cost at 0.
                     Case Else 'Split by weight, note weight calculations much exclude the total kgs sold, go with just the actual quantity for now'
                         Dim totalProductWeight As Decimal = filteredData.Sum(Function(x As DataRow) x.NzDec("Weight"))
                         If totalProductWeight <> 0D Then
-                            cost = (total / totalProductWeight) * filteredData.First().NzDec("Weight")
+                            cost = (total / totalProductWeight) * filteredData.Where(Function(x As DataRow) x.NzInt("ProductId") = productId).Sum(Function(x As DataRow) x.NzDec("Weight"))
                         End If
                 End Select
 
@@ -1160,7 +1160,7 @@ Public Class DespatchProductSummaryCalculatorHelper
 
         ' Needs at least one receipt id. With none the loop never runs and the data set is
         ' still Nothing here.
-        _sundryProducts = sundryProductDataSet.Tables(0).AsEnumerable().ToLookup(Function(dr As DataRow) dr.NzInt("ProductId"))
+        _sundryProducts = sundryProductDataSet.Tables(0).AsEnumerable().ToLookup(Function(dr As DataRow) dr.NzInt("InwardsReceiptId"))
         _sundryData = sundryProductDataSet.Tables(1).AsEnumerable().ToLookup(Function(dr As DataRow) dr.NzInt("InwardsReceiptId"))
     End Sub
 

@@ -1,0 +1,67 @@
+Imports DorleZa.Payments
+Imports DorleZa.Payments.InvoiceDataProviders
+Imports Torvovia.Core
+Imports Xunit
+
+''' <summary>
+''' The pricing key grower payments match earlier payments and invoice lines by: payment account,
+''' planting, inwards receipt and freight charge type, a missing value counting as -1.
+''' </summary>
+Public Class PricingKeyTests
+
+    Private Shared Function Lines() As DataTable
+        Dim dt As New DataTable()
+        For Each c In {"PaymentAccountId", "PlantingId", "InwardsReceiptId", "FreightChargeTypeId", "PaymentInvoiceId"}
+            dt.Columns.Add(c, GetType(Integer))
+        Next
+        For Each c In {"SalesActual", "Advanced", "PaymentDue"}
+            dt.Columns.Add(c, GetType(Decimal))
+        Next
+        Return dt
+    End Function
+
+    <Fact>
+    Public Sub PaymentsFindTheirPricingRowsOnlyWhenAllFourKeyFieldsMatch()
+        Dim dt = Lines()
+        dt.Rows.Add(12, 3, 500, 1)
+        dt.Rows.Add(12, 3, 500, 1)
+        dt.Rows.Add(12, 3, 500, 2)
+        dt.Rows.Add(12, 3, 501, 1)
+        dt.Rows.Add(12, 4, 500, 1)
+        dt.Rows.Add(13, 3, 500, 1)
+        dt.Rows.Add(12, 3, DBNull.Value, DBNull.Value)
+        dt.Rows.Add(12, 3, -1, -1)
+
+        ' As PaymentPricingDataProvider.PopulateYtdColumns matches paid-to-date rows.
+        Dim lookup = dt.AsEnumerable().ToLookup(Function(dr) New PricingKey(dr, Nothing))
+        Assert.Equal(6, lookup.Count)
+        Assert.Equal(2, lookup(New PricingKey(dt.Rows(0), Nothing)).Count())
+        Assert.Equal(2, lookup(New PricingKey(dt.Rows(7), Nothing)).Count())
+        For i = 2 To 5
+            Assert.Single(lookup(New PricingKey(dt.Rows(i), Nothing)))
+        Next
+        ' GetLatestPaymentInvoiceLines groups invoice lines by these columns.
+        Assert.Equal({"FreightChargeTypeId", "InwardsReceiptId", "PaymentAccountId", "PlantingId"},
+                     PricingKey.GetUniqueFieldNames(New PricingKey.PricingKeyOptions()).OrderBy(Function(f) f))
+    End Sub
+
+    <Fact>
+    Public Sub OnlyTheLatestInvoiceLinesOfEachPricingKeyAreKeptWithAdvancedSummedOnce()
+        Dim dt = Lines()
+        dt.Rows.Add(12, 3, 500, 1, 7, 200D, 100D, 0D)
+        dt.Rows.Add(12, 3, 500, 1, 9, 200D, 50D, 0D)
+        dt.Rows.Add(12, 3, 500, 1, 9, 200D, 25D, 0D)
+        dt.Rows.Add(12, 3, 500, 2, 5, 60D, 40D, 0D)
+
+        Dim latest = PaymentAccountSummaryDataProvider.GetLatestPaymentInvoiceLines(dt)
+
+        Assert.Equal(3, latest.Rows.Count)
+        Dim first = latest.Rows(0)
+        Assert.Equal({9, 175D, 25D}, {first.NzInt("PaymentInvoiceId"), first.NzDec("Advanced"), first.NzDec("PaymentDue")})
+        Dim second = latest.Rows(1)
+        Assert.Equal({9, 0D, 0D}, {second.NzInt("PaymentInvoiceId"), second.NzDec("Advanced"), second.NzDec("PaymentDue")})
+        Dim otherFreight = latest.Rows(2)
+        Assert.Equal({5, 40D, 20D}, {otherFreight.NzInt("PaymentInvoiceId"), otherFreight.NzDec("Advanced"), otherFreight.NzDec("PaymentDue")})
+    End Sub
+
+End Class

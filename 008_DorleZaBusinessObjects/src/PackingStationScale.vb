@@ -52,6 +52,7 @@ Public Class PackingStationScale
         End If
         Dim Weight As Double = CDbl(value)
         Result.Weight = Weight
+        Result.Valid = True
       End If
     End If
 

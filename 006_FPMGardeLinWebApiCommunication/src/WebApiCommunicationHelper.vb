@@ -263,7 +263,7 @@ Public Class WebApiCommunicationHelper
             Dim result As HttpResponseMessage = GetLoggedInClient.DeleteAsync(url).Result
             Return result
         Catch ex As Exception
-            Return New HttpResponseMessage(HttpStatusCode.BadRequest) With {.ReasonPhrase = ex.Message}
+            Return New HttpResponseMessage(HttpStatusCode.BadRequest) With {.ReasonPhrase = ex.Message.Replace(vbCrLf, "")}
         End Try
     End Function
 
@@ -352,7 +352,7 @@ Public Class WebApiCommunicationHelper
             Dim result As HttpResponseMessage = client.PostAsync(url, content).Result
             Return result
         Catch ex As Exception
-            Return New HttpResponseMessage(HttpStatusCode.BadRequest) With {.ReasonPhrase = ex.Message}
+            Return New HttpResponseMessage(HttpStatusCode.BadRequest) With {.ReasonPhrase = ex.Message.Replace(vbCrLf, "")}
         End Try
     End Function
 
@@ -369,7 +369,7 @@ Public Class WebApiCommunicationHelper
             Dim result As HttpResponseMessage = client.Patch(New Uri(url), content)
             Return result
         Catch ex As Exception
-            Return New HttpResponseMessage(HttpStatusCode.BadRequest) With {.ReasonPhrase = ex.Message}
+            Return New HttpResponseMessage(HttpStatusCode.BadRequest) With {.ReasonPhrase = ex.Message.Replace(vbCrLf, "")}
         End Try
     End Function
 
@@ -554,7 +554,7 @@ Public Class WebApiCommunicationHelper
             Dim result As HttpResponseMessage = Await client.PostAsync(url, content)   'use await
             Return result
         Catch ex As Exception
-            Return New HttpResponseMessage(HttpStatusCode.BadRequest) With {.ReasonPhrase = ex.Message}
+            Return New HttpResponseMessage(HttpStatusCode.BadRequest) With {.ReasonPhrase = ex.Message.Replace(vbCrLf, "")}
         End Try
     End Function
 End Class

@@ -410,7 +410,7 @@ Partial Public Class ScheduleProcess
         Next
         mDataTable.Columns("ProcessEnabled").DefaultValue = True
         mDataTable.Columns("StartDateTime").DefaultValue = Now
-        mDataTable.Columns("LastRun").DefaultValue = Date.MinValue
+        mDataTable.Columns("LastRun").DefaultValue = System.Data.SqlTypes.SqlDateTime.MinValue.Value
     End Sub
     Public Overrides Sub AddNew()
         MyBase.AddNew()

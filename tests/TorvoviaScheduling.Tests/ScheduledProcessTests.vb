@@ -1,0 +1,113 @@
+Imports Torvovia.Core
+Imports Torvovia.Interfaces
+Imports Xunit
+
+''' <summary>
+''' The scheduling job (/process_schedule): Application.RunScheduledProcesses runs every enabled process
+''' whose NextDue has passed, logs the result to [Core].[ScheduleLog] and moves NextDue on by its
+''' schedule. Against the SQL Server stand-in (127.0.0.1:1433), a new catalog per run.
+''' </summary>
+Public Class ScheduledProcessTests
+
+    Private Shared ReadOnly _app As CoreApplication = LoggedIn()
+
+    Private Shared Function LoggedIn() As CoreApplication
+        Dim app As New CoreApplication(
+            $"Data Source=127.0.0.1,1433;Initial Catalog=SchedTest{Guid.NewGuid().ToString("N").Substring(0, 8)};User ID=sa;Password=sa", False)
+        Assert.True(app.Login("admin", "admin", False))
+        Return app
+    End Function
+
+    ''' <summary>A subscription to the framework's own test process and its daily schedule, saved as the edit screens save them.</summary>
+    Private Shared Function SaveDailySchedule(name As String, start As Date, everyDays As Integer) As ScheduleProcess
+        Dim subscription As New Subscription(_app.SysArgs)
+        subscription.AddNew()
+        subscription.SubscriptionName = name
+        subscription.SubscriptionTypeId = Constants.SubscriptionTypeIndex.InternalProcess
+        subscription.RadProcessID = New TestRadProcess().RadProcessID
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, subscription.SaveRecord().Result)
+
+        Dim schedule As New ScheduleProcess(_app.SysArgs)
+        schedule.AddNew()
+        schedule.SubscriptionId = CInt(subscription.ID)
+        schedule.ScheduleTimeIntervalId = ScheduleTimeInterval.ScheduleTimeIntervalIndex.Daily
+        schedule.IntervalLength = everyDays
+        schedule.StartDateTime = start
+        schedule.CalcNextDue()
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, schedule.SaveRecord().Result)
+        Return schedule
+    End Function
+
+    Private Shared Function Reopened(schedule As ScheduleProcess) As ScheduleProcess
+        Dim again As New ScheduleProcess(_app.SysArgs)
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, again.OpenRecord(schedule.ID).Result)
+        Return again
+    End Function
+
+    <Fact>
+    Public Sub ADueProcessRunsIsLoggedAndMovesOnByItsIntervalWhileOneNotYetDueIsLeftAlone()
+        Dim now As Date = Date.Now
+        Dim start As Date = now.Date.AddHours(now.Hour).AddMinutes(now.Minute).AddSeconds(now.Second + 2)
+        Dim due As ScheduleProcess = SaveDailySchedule("Due every 2 days", start, 2)
+        Dim later As ScheduleProcess = SaveDailySchedule("Not yet due", start.AddHours(1), 1)
+        Assert.Equal(start, due.NextDue)
+        Dim wait As TimeSpan = start.AddSeconds(1) - Date.Now
+        If wait > TimeSpan.Zero Then Threading.Thread.Sleep(wait)
+
+        Dim winApp As New Torvovia.WinUI.Application(_app)
+        winApp.RunScheduledProcesses({"/process_schedule", "/u", "admin", "/p", "admin"})
+
+        Dim ran As ScheduleProcess = Reopened(due)
+        Assert.True(ran.LastRun >= start, $"LastRun {ran.LastRun:o} was not set by the run")
+        Assert.Equal(start.AddDays(2), ran.NextDue)
+        Assert.True(ran.ProcessEnabled)
+        Dim logs = New ScheduleLog(_app.SysArgs).ListAsScheduleLogsByScheduleProcessId(due.ScheduleProcessId, Date.Now)
+        Assert.Single(logs)
+        Assert.Equal("Due every 2 days", logs(0).SubscriptionName)
+        Assert.Equal("Process completed", logs(0).Information)
+        Assert.Equal(CInt(Constants.ScheduleLogImportanceIndex.Information), logs(0).ScheduleLogImportanceId)
+
+        Dim waiting As ScheduleProcess = Reopened(later)
+        Assert.Equal(start.AddHours(1), waiting.NextDue)
+        Assert.Equal(later.LastRun, waiting.LastRun)
+        Assert.Empty(New ScheduleLog(_app.SysArgs).ListAsScheduleLogsByScheduleProcessId(later.ScheduleProcessId, Date.Now))
+    End Sub
+
+    <Fact>
+    Public Sub NextDueIsTheFirstRunTheIntervalSelectsAfterTheLastRunAndNoneOrPastExpiryDisables()
+        Dim start As New Date(2098, 1, 1, 6, 30, 0)
+        Dim lastRun As New Date(2098, 1, 6, 7, 0, 0)
+        ' interval, every, days of month, start, expiry, expected NextDue (Nothing: disabled)
+        Dim cases As (Interval As ScheduleTimeInterval.ScheduleTimeIntervalIndex, Every As Integer, DaysOfMonth As String, Start As Date, Expiry As Date, Expected As Date?)() = {
+            (ScheduleTimeInterval.ScheduleTimeIntervalIndex.Daily, 1, "", start, Constants.EmptyDateValue, New Date(2098, 1, 7, 6, 30, 0)),
+            (ScheduleTimeInterval.ScheduleTimeIntervalIndex.Daily, 3, "", start, Constants.EmptyDateValue, New Date(2098, 1, 7, 6, 30, 0)),
+            (ScheduleTimeInterval.ScheduleTimeIntervalIndex.Daily, 4, "", start, Constants.EmptyDateValue, New Date(2098, 1, 9, 6, 30, 0)),
+            (ScheduleTimeInterval.ScheduleTimeIntervalIndex.Monthly, 1, "3,15", start, Constants.EmptyDateValue, New Date(2098, 1, 15, 6, 30, 0)),
+            (ScheduleTimeInterval.ScheduleTimeIntervalIndex.Monthly, 1, "2", start, Constants.EmptyDateValue, New Date(2098, 2, 2, 6, 30, 0)),
+            (ScheduleTimeInterval.ScheduleTimeIntervalIndex.OneTime, 0, "", New Date(2098, 1, 20, 8, 0, 0), Constants.EmptyDateValue, New Date(2098, 1, 20, 8, 0, 0)),
+            (ScheduleTimeInterval.ScheduleTimeIntervalIndex.OneTime, 0, "", start, Constants.EmptyDateValue, Nothing),
+            (ScheduleTimeInterval.ScheduleTimeIntervalIndex.Daily, 4, "", start, New Date(2098, 1, 8), Nothing)}
+
+        For Each c In cases
+            Dim schedule As New ScheduleProcess(_app.SysArgs)
+            schedule.AddNew()
+            schedule.ScheduleTimeIntervalId = c.Interval
+            schedule.IntervalLength = c.Every
+            schedule.SelectedDaysOfMonth = c.DaysOfMonth
+            schedule.StartDateTime = c.Start
+            schedule.ExpiryDateTime = c.Expiry
+            schedule.NextDue = start
+            schedule.LastRun = lastRun
+            schedule.CalcNextDue()
+            Dim label As String = $"{c.Interval} every {c.Every} days {c.DaysOfMonth} from {c.Start:g}"
+            If c.Expected.HasValue Then
+                Assert.True(schedule.ProcessEnabled, label)
+                Assert.True(c.Expected.Value = schedule.NextDue, $"{label}: {schedule.NextDue:g}")
+            Else
+                Assert.False(schedule.ProcessEnabled, label)
+                Assert.True(start = schedule.NextDue, $"{label}: {schedule.NextDue:g}")
+            End If
+        Next
+    End Sub
+
+End Class

@@ -18,14 +18,20 @@ Public Class BackupCommandTests
         File.Copy(GetType(DorleZaWinUI.MainForm).Assembly.Location, exe)
         File.WriteAllText(exe & ".config", File.ReadAllText(Path.Combine(SourceFolder(), "..", "..", "022_DorleZaWinUI", "src", "App.config")).
                           Replace("Initial Catalog=DorleZa;", $"Initial Catalog=BackupTest{Guid.NewGuid().ToString("N").Substring(0, 8)};"))
-        ' An option's value can't start with "/", so the file is named from the working folder, as users name it.
+        ' An option's value can't start with "/", so the file is named from the working folder. The server
+        ' writes it from its own, the repository that scripts/test starts it in, as scripts/start runs the program.
         Dim backup As String = Path.Combine(folder, "dz.bak")
-        Dim relativeName As String = MakeRelative(Environment.CurrentDirectory, backup)
-
-        ' The connection is named: Mono's machine configuration adds a connection of its own (scripts/start leaves it out).
-        Dim result = New StartUp({"/b", "/bf", relativeName, "/u", "admin", "/c", "Primary"}).Run(New StartUpArguments With {
-            .ExecutablePath = exe, .ProductName = "DorleZaWinUI", .UserPreLoginSettings = New UserPreLoginSettings,
-            .ClientType = ISystemArguments.ClientTypeIndex.Windows, .EncryptConnectionString = False})
+        Dim previousFolder As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = Path.GetFullPath(Path.Combine(SourceFolder(), "..", ".."))
+        Dim result As StartUp.StartUpResult
+        Try
+            ' The connection is named: Mono's machine configuration adds a connection of its own (scripts/start leaves it out).
+            result = New StartUp({"/b", "/bf", MakeRelative(Environment.CurrentDirectory, backup), "/u", "admin", "/c", "Primary"}).Run(New StartUpArguments With {
+                .ExecutablePath = exe, .ProductName = "DorleZaWinUI", .UserPreLoginSettings = New UserPreLoginSettings,
+                .ClientType = ISystemArguments.ClientTypeIndex.Windows, .EncryptConnectionString = False})
+        Finally
+            Environment.CurrentDirectory = previousFolder
+        End Try
 
         Assert.Equal(StartUp.StartUpResult.End, result)
         Using zip = ZipFile.OpenRead(Path.ChangeExtension(backup, ".zip"))

@@ -532,6 +532,7 @@ Public Class DespatchProductSummaryCalculatorHelper
                 'Work out the costs for the variable products'
                 Dim total As Decimal = costLines(0).NzDec("Total")
                 Dim cost As Decimal = 0D
+                Dim productRows As IEnumerable(Of DataRow) = filteredData.Where(Function(x As DataRow) x.NzInt("ProductId") = productId)
                 Select Case costLines(0).NzInt("ChargeMethodId")
                     ' Charge method 17 shares by pack count. A total of 120 over counts of 30
                     ' and 10, with 30 for this product, gives 120 / 40 * 30 = 90. A zero total
@@ -539,7 +540,7 @@ Public Class DespatchProductSummaryCalculatorHelper
                     Case 17
                         Dim totalUnitQty As Decimal = filteredData.Sum(Function(x As DataRow) x.NzDec("UnitQuantity"))
                         If totalUnitQty <> 0D Then
-                            cost = (total / totalUnitQty) * filteredData.Where(Function(x As DataRow) x.NzInt("ProductId") = productId).Sum(Function(x As DataRow) x.NzDec("UnitQuantity"))
+                            cost = (total / totalUnitQty) * productRows.Sum(Function(x As DataRow) x.NzDec("UnitQuantity"))
                         End If
 
                     ' Charge method 15 uses the same share after dividing the total by 100. A
@@ -547,7 +548,7 @@ Public Class DespatchProductSummaryCalculatorHelper
                     Case 15
                         Dim totalUnitQty As Decimal = filteredData.Sum(Function(x As DataRow) x.NzDec("UnitQuantity"))
                         If totalUnitQty <> 0D Then
-                            cost = ((total / 100D) / totalUnitQty) * filteredData.Where(Function(x As DataRow) x.NzInt("ProductId") = productId).Sum(Function(x As DataRow) x.NzDec("UnitQuantity"))
+                            cost = ((total / 100D) / totalUnitQty) * productRows.Sum(Function(x As DataRow) x.NzDec("UnitQuantity"))
                         End If
 
                     ' Every other charge method shares by weight. A total of 50 over 200 and
@@ -556,7 +557,7 @@ Public Class DespatchProductSummaryCalculatorHelper
                     Case Else 'Split by weight, note weight calculations much exclude the total kgs sold, go with just the actual quantity for now'
                         Dim totalProductWeight As Decimal = filteredData.Sum(Function(x As DataRow) x.NzDec("Weight"))
                         If totalProductWeight <> 0D Then
-                            cost = (total / totalProductWeight) * filteredData.Where(Function(x As DataRow) x.NzInt("ProductId") = productId).Sum(Function(x As DataRow) x.NzDec("Weight"))
+                            cost = (total / totalProductWeight) * productRows.Sum(Function(x As DataRow) x.NzDec("Weight"))
                         End If
                 End Select
 

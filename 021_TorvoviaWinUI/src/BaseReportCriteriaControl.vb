@@ -350,6 +350,7 @@ Partial Public Class BaseReportCriteriaControl
                 ' code.
                 objRadDeliveryArguments.SetFileName(mOutputSubscription.FilenameFormat, drSub, DeliveryFormatCode)
                 objRadDeliveryArguments.FTPAccessId = mOutputSubscription.FTPAccessId
+                objRadDeliveryArguments.DeliveryPath = mOutputSubscription.DeliveryPath
                 lstDeliveryArguments.Add(objRadDeliveryArguments)
             Next
         Else
@@ -360,6 +361,7 @@ Partial Public Class BaseReportCriteriaControl
             objRadDeliveryArguments.DeliveryFormatId = mOutputSubscription.DeliveryFormatId
             objRadDeliveryArguments.SetFileName(mOutputSubscription.FilenameFormat, Nothing, DeliveryFormatCode)
             objRadDeliveryArguments.FTPAccessId = mOutputSubscription.FTPAccessId
+            objRadDeliveryArguments.DeliveryPath = mOutputSubscription.DeliveryPath
             lstDeliveryArguments.Add(objRadDeliveryArguments)
         End If
         For Each args In lstDeliveryArguments

@@ -372,6 +372,7 @@ Public Class BaseReportCriteriaControlV2
                 ' single-delivery branch passes Nothing.
                 delivery.SetFileName(outputSubscritpion.FilenameFormat, row, ext)
                 delivery.FTPAccessId = outputSubscritpion.FTPAccessId
+                delivery.DeliveryPath = outputSubscritpion.DeliveryPath
                 deliveries.Add(delivery)
             Next
         Else
@@ -382,6 +383,7 @@ Public Class BaseReportCriteriaControlV2
             delivery.DeliveryFormatId = CType(outputSubscritpion.DeliveryFormatId, Torvovia.Interfaces.Constants.DeliveryFormatIndex)
             delivery.SetFileName(outputSubscritpion.FilenameFormat, Nothing, ext)
             delivery.FTPAccessId = outputSubscritpion.FTPAccessId
+            delivery.DeliveryPath = outputSubscritpion.DeliveryPath
             deliveries.Add(delivery)
         End If
 

@@ -5,7 +5,7 @@ Imports Xunit
 ''' <summary>
 ''' The scheduling job (/process_schedule): Application.RunScheduledProcesses runs every enabled process
 ''' whose NextDue has passed, logs the result to [Core].[ScheduleLog] and moves NextDue on by its
-''' schedule. Against the SQL Server stand-in (127.0.0.1:1433), a new catalog per run.
+''' schedule; a report subscription delivers its report as a file. Against the SQL Server stand-in (127.0.0.1:1433), a new catalog per run.
 ''' </summary>
 Public Class ScheduledProcessTests
 
@@ -26,10 +26,13 @@ Public Class ScheduledProcessTests
         subscription.SubscriptionTypeId = Constants.SubscriptionTypeIndex.InternalProcess
         subscription.RadProcessID = New TestRadProcess().RadProcessID
         Assert.Equal(IMethodResult.MethodResultStatus.Success, subscription.SaveRecord().Result)
+        Return SaveSchedule(CInt(subscription.ID), start, everyDays)
+    End Function
 
+    Private Shared Function SaveSchedule(subscriptionId As Integer, start As Date, everyDays As Integer) As ScheduleProcess
         Dim schedule As New ScheduleProcess(_app.SysArgs)
         schedule.AddNew()
-        schedule.SubscriptionId = CInt(subscription.ID)
+        schedule.SubscriptionId = subscriptionId
         schedule.ScheduleTimeIntervalId = ScheduleTimeInterval.ScheduleTimeIntervalIndex.Daily
         schedule.IntervalLength = everyDays
         schedule.StartDateTime = start
@@ -108,6 +111,41 @@ Public Class ScheduledProcessTests
                 Assert.True(start = schedule.NextDue, $"{label}: {schedule.NextDue:g}")
             End If
         Next
+    End Sub
+
+    <Fact>
+    Public Sub ADueReportSubscriptionWritesItsReportAsCsvIntoItsDeliveryFolder()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "sched" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        AppLog.WriteAppLog(_app.SysArgs, "Test", "ScheduledReportKey", "written before the run", 1.5, False)
+        Dim subscription As New Subscription(_app.SysArgs)
+        subscription.AddNew()
+        subscription.SubscriptionName = "App log to a folder"
+        subscription.SubscriptionTypeId = Constants.SubscriptionTypeIndex.Report
+        subscription.RadProcessID = New Guid(Torvovia.WinUI.AppLogReportCriteria.REPORT_CRITERIA_CONTROL_GUID_STRING)
+        subscription.LogEnabled = True
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, subscription.SaveRecord().Result)
+        Dim output As New OutputSubscription(_app.SysArgs)
+        output.AddNew()
+        output.SubscriptionId = CInt(subscription.ID)
+        output.DataFormatId = Constants.OutputSubscriptionDataFormatIndex.Generic
+        output.DeliveryMethodId = Constants.DeliveryMethodIndex.FileSystem
+        output.DeliveryFormatId = Constants.DeliveryFormatIndex.CSV
+        output.DeliveryPath = folder
+        output.FilenameFormat = "applog"
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, output.SaveRecord().Result)
+        Dim now As Date = Date.Now
+        Dim schedule As ScheduleProcess = SaveSchedule(CInt(subscription.ID), now.Date.AddHours(now.Hour).AddMinutes(now.Minute).AddSeconds(now.Second + 2), 1)
+        Threading.Thread.Sleep(3000)
+
+        Dim winApp As New Torvovia.WinUI.Application(_app)
+        winApp.RunScheduledProcesses({"/process_schedule", "/u", "admin", "/p", "admin"})
+
+        Dim logs = New ScheduleLog(_app.SysArgs).ListAsScheduleLogsByScheduleProcessId(schedule.ScheduleProcessId, Date.Now)
+        Assert.Equal({"Process completed"}, logs.Select(Function(l) l.Information))
+        Dim csv As String = IO.File.ReadAllText(IO.Path.Combine(folder, "applog.csv"))
+        Assert.StartsWith("App Log Report", csv)
+        Assert.Contains("ScheduledReportKey", csv)
     End Sub
 
 End Class

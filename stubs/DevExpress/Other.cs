@@ -58,13 +58,14 @@ namespace DevExpress.XtraWizard
     // Shows one page at a time with Back/Next/Finish/Cancel buttons underneath.
     public class WizardControl : Control, ISupportInitialize
     {
-        readonly FlowLayoutPanel buttons = new FlowLayoutPanel { Dock = DockStyle.Bottom, Height = 36, FlowDirection = FlowDirection.RightToLeft };
+        // The buttons are the control's own children, as callers look for them there; the strip keeps the pages above them.
+        readonly Panel buttonStrip = new Panel { Dock = DockStyle.Bottom, Height = 36 };
         readonly Button back = new WizardButton { Text = "< Back" }, next = new WizardButton { Text = "Next >" }, finish = new WizardButton { Text = "&Finish" }, cancel = new WizardButton { Text = "Cancel" };
         BaseWizardPage selected;
         public WizardControl()
         {
-            buttons.Controls.AddRange(new Control[] { cancel, finish, next, back });
-            Controls.Add(buttons);
+            Controls.Add(buttonStrip);
+            Controls.AddRange(new Control[] { cancel, finish, next, back });
             back.Click += (s, e) => Move(-1, PrevClick);
             next.Click += (s, e) => Move(1, NextClick);
             // Finish and Cancel close the window by themselves only when it is shown modally.
@@ -105,6 +106,7 @@ namespace DevExpress.XtraWizard
             foreach (var p in AllPages) p.Visible = p == selected;
             if (selected.Parent != this) Controls.Add(selected);
             selected.BringToFront();
+            foreach (var b in new[] { cancel, finish, next, back }) b.BringToFront();
             UpdateButtons();
             SelectedPageChanged?.Invoke(this, new WizardPageChangedEventArgs(prev, selected, direction));
         }
@@ -112,9 +114,16 @@ namespace DevExpress.XtraWizard
         {
             var list = AllPages.ToList(); int i = list.IndexOf(selected);
             back.Enabled = i > 0 && selected.AllowBack; next.Enabled = i < list.Count - 1 && selected.AllowNext;
-            finish.Visible = i == list.Count - 1 || selected is CompletionWizardPage; finish.Enabled = selected.AllowFinish; cancel.Enabled = selected.AllowCancel;
+            finish.Visible = i == list.Count - 1 || selected is CompletionWizardPage; finish.Enabled = selected.AllowFinish; cancel.Enabled = selected.AllowCancel; PerformLayout();
         }
         protected override void OnCreateControl() { base.OnCreateControl(); if (selected == null) Show(AllPages.FirstOrDefault(), Direction.Forward); }
+        protected override void OnLayout(LayoutEventArgs e)
+        {
+            base.OnLayout(e);
+            int x = ClientSize.Width;
+            foreach (var b in new[] { cancel, finish, next, back })
+                if (b.Visible) { x -= b.Width + 6; b.Location = new Point(x, buttonStrip.Top + (buttonStrip.Height - b.Height) / 2); }
+        }
         public void BeginInit() { }
         public void EndInit() { }
     }

@@ -55,6 +55,8 @@ Public MustInherit Class BaseTableBusinessClass
     End Property
     Public Overrides Sub AddNew()
         CreateDataRow()
+        ' As the other Core records do; edit screens load their lists by this date.
+        If mDataTable.Columns.Contains("CreatedDateTime") Then mDataRow("CreatedDateTime") = Now
         mbIsNew = True
         OldId = 0
         RecordIsDeleted = False

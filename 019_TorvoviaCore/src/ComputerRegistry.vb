@@ -23,7 +23,7 @@ Public Class ComputerRegistry
 #End Region
 
 #Region "Common Constants"
-    Public Const TABLE_NAME As String = "ComputerRegistry"
+    Public Const TABLE_NAME As String = "[Core].[ComputerRegistry]"
     Public Const ID_FIELDNAME As String = "ComputerRegistryID"
     Public Overrides ReadOnly Property FindMember() As String
         Get

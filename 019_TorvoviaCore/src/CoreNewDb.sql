@@ -581,6 +581,12 @@ INSERT INTO [Core].[OutputSubscriptionDataFormat] ([OutputSubscriptionDataFormat
 VALUES ('GEN', 'Generic'), ('PRE', 'Pre-saved Report Criteria');
 INSERT INTO [Core].[ApplicationMetricActivity] ([ActivityName])
 VALUES ('Started'), ('Shown'), ('Closed'), ('User Logged In'), ('User Logged Off');
+INSERT INTO [Core].[AppUserConnectionAction] ([AppUserConnectionActionName]) VALUES ('Login'), ('Logout');
+INSERT INTO [Core].[FTPAccessDirection] ([FTPAccessDirectionName])
+VALUES ('Up'), ('Down'), ('Up No Source Folder'), ('Other Email File Write'), ('Torvovia Customer Care');
+INSERT INTO [Core].[FTPAccessLogType] ([FTPAccessLogTypeCode], [FTPAccessLogTypeDescription]) VALUES ('INFO', 'Info'), ('ERR', 'Error');
+INSERT INTO [Core].[AuditAction] ([AuditActionName])
+VALUES ('Added'), ('Modified'), ('Removed'), ('RemoveAll'), ('Logon'), ('LogonOff'), ('UnhandledError'), ('Custom'), ('FailedLogin'), ('Deactivate'), ('BulkDeactivate');
 INSERT INTO [Core].[ReportCriteriaGroup] ([ReportCriteriaGroupID], [ReportCriteriaGroupName], [ReportCriteriaGroupSortOrder])
 VALUES ('5C1E0B6A-2F4D-4E8B-9A3C-7D1F2E3B4A50', 'Core Reports', 1);
 INSERT INTO [Core].[ReportCriteriaControl] ([ReportCriteriaControlID], [ReportTitle], [ProcessAssemblyName], [ProcessTypeName], [ReportCriteriaGroupID], [ReportCriteriaControlSortOrder])

@@ -414,8 +414,6 @@ Partial Public Class ScheduleProcess
     End Sub
     Public Overrides Sub AddNew()
         MyBase.AddNew()
-        ' As the other Core records do; the edit screen loads its lists by this date.
-        mDataRow("CreatedDateTime") = Now
         CreatedByAppUserId = CInt(Data.Nz(mSysArgs.AppUserId, 0))
     End Sub
 #End Region

@@ -55,4 +55,24 @@ Public Class CoreDatabaseTests
         Assert.Equal("Graders", reread.AppUserGroupName)
     End Sub
 
+    <Fact>
+    Public Sub AComputerRegistryValueIsChangedFoundAndDeletedInItsCoreTable()
+        Dim value As New ComputerRegistry(_app.SysArgs)
+        value.AddNew()
+        value.ComputerName = "PACKSTATION1"
+        value.BranchName = "Scales"
+        value.KeyName = "Port"
+        value.KeyValue = "COM1"
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, value.SaveRecord().Result)
+
+        ' The edit screen's save checks the row's time stamp, and its delete checks the row exists.
+        Dim edited As New ComputerRegistry(_app.SysArgs)
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, edited.OpenRecord(value.ID).Result)
+        edited.KeyValue = "COM2"
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, edited.SaveRecord().Result)
+        Assert.True(edited.RecordExists(value.ID))
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, edited.DeleteRecord(value.ID, False, True).Result)
+        Assert.False(edited.RecordExists(value.ID))
+    End Sub
+
 End Class

@@ -710,6 +710,8 @@ namespace DevExpress.XtraEditors
                 if (!string.IsNullOrEmpty(c.FormatString)) col.DefaultCellStyle.Format = c.FormatString;
                 grid.Columns.Add(col);
             }
+            // Hosted in a drop-down, the grid has no form to lend it a binding context, and without one it makes no rows.
+            grid.BindingContext = new BindingContext();
             grid.DataSource = list;
             grid.Size = new Size(Math.Max(Width, Properties.PopupWidth > 0 ? Properties.PopupWidth : Properties.PopupFormSize.Width), Math.Min(Properties.DropDownRows, Math.Max(1, list.Count)) * 22 + (grid.ColumnHeadersVisible ? 24 : 2));
             int idx = ItemIndex;
@@ -1044,7 +1046,7 @@ namespace DevExpress.XtraEditors
                 var ce = new ItemCheckingEventArgs(e.Index, e.NewValue, e.CurrentValue);
                 ItemChecking?.Invoke(this, ce);
                 if (ce.Cancel) { e.NewValue = e.CurrentValue; return; }
-                if (e.Index < Items.Count) Items[e.Index].CheckState = e.NewValue;
+                if (e.Index < Items.Count) { filling = true; Items[e.Index].CheckState = e.NewValue; filling = false; }
                 BeginInvokeItemCheck(e.Index, e.NewValue);
             };
         }
@@ -1075,8 +1077,14 @@ namespace DevExpress.XtraEditors
         {
             filling = true;
             base.Items.Clear();
-            foreach (var i in Items) base.Items.Add(i, i.CheckState);
+            foreach (var i in Items) { base.Items.Add(i, i.CheckState); i.CheckStateChanged = ItemCheckStateChanged; }
             filling = false;
+        }
+        void ItemCheckStateChanged(CheckedListBoxItem item)
+        {
+            int index = Items.IndexOf(item);
+            if (filling || index < 0 || index >= base.Items.Count) return;
+            filling = true; base.SetItemCheckState(index, item.CheckState); filling = false;
         }
         public new CheckState GetItemCheckState(int index) => Items[index].CheckState;
         public new bool GetItemChecked(int index) => Items[index].CheckState == CheckState.Checked;

@@ -194,7 +194,10 @@ namespace DevExpress.XtraEditors.Controls
         public CheckedListBoxItem(object value, string description, CheckState state, bool enabled) : this(value, description, state) { Enabled = enabled; }
         public object Value { get; set; }
         public string Description { get; set; }
-        public CheckState CheckState { get; set; }
+        CheckState checkState;
+        // The list that shows the item redraws its box when the state is set on the item itself.
+        internal Action<CheckedListBoxItem> CheckStateChanged;
+        public CheckState CheckState { get => checkState; set { if (checkState == value) return; checkState = value; CheckStateChanged?.Invoke(this); } }
         public bool Enabled { get; set; } = true;
         public object Tag { get; set; }
         public override string ToString() => Description ?? Value?.ToString() ?? "";
@@ -207,6 +210,9 @@ namespace DevExpress.XtraEditors.Controls
         public CheckedListBoxItem Add(object value, string description) { var i = new CheckedListBoxItem(value, description); Add(i); return i; }
         public CheckedListBoxItem Add(object value, bool isChecked) { var i = new CheckedListBoxItem(value, isChecked); Add(i); return i; }
         public CheckedListBoxItem Add(object value, string description, CheckState state, bool enabled) { var i = new CheckedListBoxItem(value, description, state, enabled); Add(i); return i; }
+        // The typed forms are named here, or Add(item) and this[index] would bind to the object forms below.
+        public new void Add(CheckedListBoxItem item) => base.Add(item);
+        public new CheckedListBoxItem this[int index] { get => base[index]; set => base[index] = value; }
         public CheckedListBoxItem this[object value] => this.FirstOrDefault(i => Equals(i.Value, value));
         protected override void OnChanged() => CollectionChanged?.Invoke(this, EventArgs.Empty);
     }

@@ -76,4 +76,58 @@ Public Class ListControlTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AGenericListsAddOpensAnEditFormAndChangeOpensTheFocusedRecord()
+        Dim coreApp As New CoreApplication(
+            $"Data Source=127.0.0.1,1433;Initial Catalog=UiTest{Guid.NewGuid().ToString("N").Substring(0, 8)};User ID=sa;Password=sa", False)
+        Assert.True(coreApp.Login("admin", "admin", False))
+        Dim winApp As New Torvovia.WinUI.Application(coreApp)
+        ' An error the list reports comes as a modal dialog: note its text and close it.
+        Dim errors As New List(Of String)
+        Dim watcher As New Timer With {.Interval = 200}
+        AddHandler watcher.Tick, Sub()
+                                     For Each f In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                                         errors.Add(String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
+                                         f.DialogResult = DialogResult.Cancel
+                                     Next
+                                 End Sub
+        watcher.Start()
+
+        Assert.True(winApp.ShowByNavControlItemTag("MetricActivities"))
+        Dim list = System.Windows.Forms.Application.OpenForms.OfType(Of Torvovia.WinUI.WelteLix.GenericListForm)().Single().GenericListControl
+        list.RecordNew()
+        list.RecordChange()
+        watcher.Stop()
+        Assert.Empty(errors)
+        ' The seeded activities are listed by name, and the first is focused.
+        Assert.Equal({"Add Application Metric Activity", "Application Metric Activity: Closed"},
+                     System.Windows.Forms.Application.OpenForms.OfType(Of Torvovia.WinUI.WelteLix.GenericEditForm)().Select(Function(f) f.Text))
+        For Each f As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().ToList()
+            f.Close()
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub TheUserEditFormOpensForANewUserAndShowsAnExistingUsersGroupTicked()
+        Dim coreApp As New CoreApplication(
+            $"Data Source=127.0.0.1,1433;Initial Catalog=UiTest{Guid.NewGuid().ToString("N").Substring(0, 8)};User ID=sa;Password=sa", False)
+        Assert.True(coreApp.Login("admin", "admin", False))
+        Dim winApp As New Torvovia.WinUI.Application(coreApp)
+
+        Using added As New Torvovia.WinUI.AppUserEdit(coreApp.SysArgs)
+            added.OpenForm(0)
+            Assert.True(added.Visible)
+        End Using
+        ' The seeded administrator belongs to the Administrators group.
+        Using edited As New Torvovia.WinUI.AppUserEdit(coreApp.SysArgs)
+            edited.OpenForm(1)
+            Dim groups As CheckedListBox = FindControls(Of CheckedListBox)(edited).Single()
+            Assert.Equal({"Administrators"}, groups.CheckedItems.Cast(Of Object)().Select(Function(i) i.ToString()))
+        End Using
+    End Sub
+
+    Friend Shared Function FindControls(Of T As Control)(parent As Control) As IEnumerable(Of T)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) If(TypeOf c Is T, {DirectCast(c, T)}, FindControls(Of T)(c)))
+    End Function
+
 End Class

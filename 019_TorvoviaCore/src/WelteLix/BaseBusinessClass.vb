@@ -97,7 +97,8 @@ Namespace WelteLix
             Return FetchListForComboControl(args)
         End Function
         Public Overridable Function FetchListDataObjectByTableName(ByVal tableName As String) As IRGDataObject Implements IRGDataObject.FetchListDataObjectByTableName
-            Return If(String.Equals(tableName, Me.TableName, StringComparison.OrdinalIgnoreCase), Me, Nothing)
+            ' A list row's table carries the name GetDataTable gives it.
+            Return If(String.Equals(tableName, "dat" & Me.GetType.Name, StringComparison.OrdinalIgnoreCase) OrElse String.Equals(tableName, Me.TableName, StringComparison.OrdinalIgnoreCase), Me, Nothing)
         End Function
         Public Overridable Sub FetchListMasterRowExpanding(ByVal datRow As DataRow) Implements IRGDataObject.FetchListMasterRowExpanding
         End Sub
@@ -224,6 +225,8 @@ Namespace WelteLix
         End Function
         Public Function PopulateRecordValues(ByVal cps As List(Of PropertyControl), ByRef errMsg As String) As Boolean Implements IRGDataObject.PopulateRecordValues
             For Each cp As PropertyControl In cps
+                ' A read-only property is shown on the form but not written back.
+                If Me.GetType.GetProperties().Any(Function(p) p.Name = cp.PropertyName AndAlso Not p.CanWrite) Then Continue For
                 If Not SetPropertyValue(cp.PropertyName, cp.Value, errMsg) Then Return False
             Next
             Return True

@@ -172,7 +172,7 @@ Namespace WelteLix
                         Throw New ApplicationException(String.Format("Control Not set for propertyname = {0}",
                                                                           propertyName))
                     Else
-                        SetControlValue(ctrl.Control, value, False)
+                        SetControlValue(CType(ctrl.Control, Control), value, False)
                     End If
                 End If
             Next
@@ -187,7 +187,7 @@ Namespace WelteLix
                         Throw New ApplicationException(String.Format("Control Not set for propertyname = {0}",
                                                                           propertyName))
                     Else
-                        SetControlValue(ctrl.Control, value, isReadOnly)
+                        SetControlValue(CType(ctrl.Control, Control), value, isReadOnly)
                     End If
                 End If
             Next
@@ -196,7 +196,7 @@ Namespace WelteLix
         Public Sub ResetControlValues()
             For Each ctrl As ControlProperties In ControlProperties
                 ' Every property must have a control, or this throws.
-                SetControlValue(ctrl.Control, ctrl.InitialValue, False)
+                SetControlValue(CType(ctrl.Control, Control), ctrl.InitialValue, False)
             Next
         End Sub
 
@@ -558,7 +558,7 @@ Namespace WelteLix
                         ' The selected key is converted with CInt, so the list must send an
                         ' integer-convertible key. Only the first property holding this message ID
                         ' is set.
-                        SetControlValue(prop.Control, CInt(Message), False)
+                        SetControlValue(CType(prop.Control, Control), CInt(Message), False)
                         Exit Sub
                     End If
                 Next

@@ -585,6 +585,7 @@ INSERT INTO [Core].[AppUserConnectionAction] ([AppUserConnectionActionName]) VAL
 INSERT INTO [Core].[FTPAccessDirection] ([FTPAccessDirectionName])
 VALUES ('Up'), ('Down'), ('Up No Source Folder'), ('Other Email File Write'), ('Torvovia Customer Care');
 INSERT INTO [Core].[FTPAccessLogType] ([FTPAccessLogTypeCode], [FTPAccessLogTypeDescription]) VALUES ('INFO', 'Info'), ('ERR', 'Error');
+INSERT INTO [Core].[PurgeTableType] ([PurgeTableTypeName]) VALUES ('Inventory Table');
 INSERT INTO [Core].[AuditAction] ([AuditActionName])
 VALUES ('Added'), ('Modified'), ('Removed'), ('RemoveAll'), ('Logon'), ('LogonOff'), ('UnhandledError'), ('Custom'), ('FailedLogin'), ('Deactivate'), ('BulkDeactivate');
 INSERT INTO [Core].[ReportCriteriaGroup] ([ReportCriteriaGroupID], [ReportCriteriaGroupName], [ReportCriteriaGroupSortOrder])

@@ -304,7 +304,7 @@ Partial Public Class MinTranslationTextEdit
     End Property
 
     Private Sub TranslationTypeIdControlLoad()
-        UIHelper.BindDapperObjectToComboControl(Me.BusinessObject, Me.BusinessObject.CreateFilterArguments, Me.CmbTranslationTypeId, addItemIndex.All)
+        ControlLoadsModule.CmbTranslationTypeIdLoad(mSysArgs, Me.CmbTranslationTypeId, addItemIndex.All)
     End Sub
 
     Private _dteCreatedDateTime As Date

@@ -725,14 +725,16 @@ Public Class ObjectSecurityGroupEdit
     End Sub
 
     ''' <summary>
-    ''' Cache collection starts before the list saves. It is dropped when SaveData reports failure
-    ''' or throws, and the exception is passed on to the caller.
+    ''' Cache collection starts before the list saves. It is committed when SaveData succeeds and
+    ''' dropped when it reports failure or throws, and the exception is passed on to the caller.
     ''' </summary>
     Private Function AppUserGroupCheckedListSave(ByRef errMsg As String) As Boolean
         Try
             objObjectEvents.CacheStart()
             If Me.AppUserGroupCheckedListControl1.SaveData(errMsg) = False Then
                 objObjectEvents.CacheDrop()
+            Else
+                objObjectEvents.CacheObjectTypeCommit()
             End If
             Return True
         Catch ex As Exception
@@ -753,6 +755,8 @@ Public Class ObjectSecurityGroupEdit
             objObjectEvents.CacheStart()
             If Me.ObjectSecurityCheckedListControl1.SaveData(errMsg) = False Then
                 objObjectEvents.CacheDrop()
+            Else
+                objObjectEvents.CacheObjectTypeCommit()
             End If
             Return True
         Catch ex As Exception

@@ -491,7 +491,7 @@ namespace SqlServerStandIn
             switch (tn)
             {
                 case "int": case "bigint": case "smallint": case "tinyint": return "CAST(TRUNCATE(" + x + ", 0) AS SIGNED)";   // SQL Server truncates
-                case "bit": return "(CASE WHEN (" + x + ") IS NULL THEN NULL WHEN (" + x + ") IN ('true','TRUE') THEN 1 WHEN (" + x + ") IN ('false','FALSE') THEN 0 WHEN (" + x + ") <> 0 THEN 1 ELSE 0 END)";
+                case "bit": return "(CASE WHEN (" + x + ") IS NULL THEN NULL WHEN CAST((" + x + ") AS CHAR) IN ('true','TRUE') THEN 1 WHEN CAST((" + x + ") AS CHAR) IN ('false','FALSE') THEN 0 WHEN (" + x + ") <> 0 THEN 1 ELSE 0 END)";   // as text: MariaDB reads 0 = 'true' as true
                 case "decimal": case "numeric": return "CAST(" + x + " AS DECIMAL(" + (targs.Count > 0 ? targs[0] : "18") + "," + (targs.Count > 1 ? targs[1] : "0") + "))";
                 case "money": case "smallmoney": return "CAST(" + x + " AS DECIMAL(19,4))";
                 case "float": case "real": return "CAST(" + x + " AS DOUBLE)";

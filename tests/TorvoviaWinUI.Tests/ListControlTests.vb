@@ -126,6 +126,24 @@ Public Class ListControlTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub SavingASecurityGroupLeavesObjectEventsReachingTheOpenLists()
+        Dim coreApp As New CoreApplication(
+            $"Data Source=127.0.0.1,1433;Initial Catalog=UiTest{Guid.NewGuid().ToString("N").Substring(0, 8)};User ID=sa;Password=sa", False)
+        Assert.True(coreApp.Login("admin", "admin", False))
+        Dim winApp As New Torvovia.WinUI.Application(coreApp)
+
+        Using edit As New Torvovia.WinUI.ObjectSecurityGroupEdit(coreApp.SysArgs)
+            edit.OpenForm(0)
+            edit.ObjectSecurityGroupName = "Supervisors"
+            Assert.True(edit.SaveRecord())
+        End Using
+        Dim heard As New List(Of String)
+        AddHandler coreApp.SysArgs.ObjectEvents.evtObjectChanged, Sub(objectType, action, values) heard.Add(objectType)
+        coreApp.SysArgs.ObjectEvents.ObjectChanged("AppUserGroup", IObjectEvents.zalbeRexAction.Update, 1)
+        Assert.Equal({"AppUserGroup"}, heard)
+    End Sub
+
     Friend Shared Function FindControls(Of T As Control)(parent As Control) As IEnumerable(Of T)
         Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) If(TypeOf c Is T, {DirectCast(c, T)}, FindControls(Of T)(c)))
     End Function

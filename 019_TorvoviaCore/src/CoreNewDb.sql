@@ -586,6 +586,16 @@ INSERT INTO [Core].[FTPAccessDirection] ([FTPAccessDirectionName])
 VALUES ('Up'), ('Down'), ('Up No Source Folder'), ('Other Email File Write'), ('Torvovia Customer Care');
 INSERT INTO [Core].[FTPAccessLogType] ([FTPAccessLogTypeCode], [FTPAccessLogTypeDescription]) VALUES ('INFO', 'Info'), ('ERR', 'Error');
 INSERT INTO [Core].[PurgeTableType] ([PurgeTableTypeName]) VALUES ('Inventory Table');
+INSERT INTO [Core].[ScheduleTimeInterval] ([ScheduleTimeIntervalName]) VALUES ('One Time'), ('Daily'), ('Weekly'), ('Monthly');
+INSERT INTO [Core].[ScheduleTimeUnit] ([ScheduleTimeUnitCode], [ScheduleTimeUnitPluralCode], [ScheduleTimeUnitDescription], [ScheduleTimeUnitPluralDescription])
+VALUES ('min', 'mins', 'Minute', 'Minutes'), ('hr', 'hrs', 'Hour', 'Hours'), ('day', 'days', 'Day', 'Days'), ('wk', 'wks', 'Week', 'Weeks');
+INSERT INTO [Core].[ScheduleDaysOfWeek] ([ScheduleDaysOfWeekCode], [ScheduleDaysOfWeekDescription])
+VALUES ('Sun', 'Sunday'), ('Mon', 'Monday'), ('Tue', 'Tuesday'), ('Wed', 'Wednesday'), ('Thu', 'Thursday'), ('Fri', 'Friday'), ('Sat', 'Saturday');
+INSERT INTO [Core].[ScheduleWeeksOfMonth] ([ScheduleWeeksOfMonthCode], [ScheduleWeeksOfMonthDescription])
+VALUES ('1st', 'First'), ('2nd', 'Second'), ('3rd', 'Third'), ('4th', 'Fourth'), ('5th', 'Fifth');
+INSERT INTO [Core].[ScheduleDaysOfMonth] ([ScheduleDaysOfMonthDescription]) VALUES ('1'), ('2'), ('3'), ('4'), ('5'), ('6'), ('7'), ('8'), ('9'), ('10'), ('11'), ('12'), ('13'), ('14'), ('15'), ('16'), ('17'), ('18'), ('19'), ('20'), ('21'), ('22'), ('23'), ('24'), ('25'), ('26'), ('27'), ('28'), ('29'), ('30'), ('31');
+INSERT INTO [Core].[ScheduleMonthsOfYear] ([ScheduleMonthsOfYearCode], [ScheduleMonthsOfYearDescription])
+VALUES ('Jan', 'January'), ('Feb', 'February'), ('Mar', 'March'), ('Apr', 'April'), ('May', 'May'), ('Jun', 'June'), ('Jul', 'July'), ('Aug', 'August'), ('Sep', 'September'), ('Oct', 'October'), ('Nov', 'November'), ('Dec', 'December');
 INSERT INTO [Core].[AuditAction] ([AuditActionName])
 VALUES ('Added'), ('Modified'), ('Removed'), ('RemoveAll'), ('Logon'), ('LogonOff'), ('UnhandledError'), ('Custom'), ('FailedLogin'), ('Deactivate'), ('BulkDeactivate');
 INSERT INTO [Core].[ReportCriteriaGroup] ([ReportCriteriaGroupID], [ReportCriteriaGroupName], [ReportCriteriaGroupSortOrder])

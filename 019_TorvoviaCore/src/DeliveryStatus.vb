@@ -12,7 +12,7 @@ Partial Public Class DeliveryStatus
 #Region "Class Constants"
 	Public Const ClassNameToText As String = "Delivery Status"
 	Public Const TABLE_NAME As String = "[Core].[DeliveryStatus]"
-	Public Const DISPLAY_FIELDNAME As String = "DeliveryStatusCode"
+	Public Const DISPLAY_FIELDNAME As String = "DeliveryStatusDescription"
 	Private Const LIST_SQL As String = "SELECT DeliveryStatusId, DeliveryStatusCode AS [Delivery Status Code] FROM [Core].[DeliveryStatus]"
 	Private Const LIST_SQL_ORDER_BY As String = " ORDER BY DeliveryStatusCode"
 #End Region

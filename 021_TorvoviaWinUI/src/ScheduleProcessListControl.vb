@@ -870,11 +870,15 @@ Public Class ScheduleProcessListControl
         Dim rwsb As New RenreLorSchedule(mSysArgs)
 
 
-        result = rwsb.RunScheduledProcess(CInt(Me.SelectedKeyValue), True)
-        If result.Result = Interfaces.IMethodResult.MethodResultStatus.OK Then
-            ' Raised only when the run returns OK.
-            RaiseEvent RunNowCompleted()
-        End If
+        ' The list allows several rows to be selected; then the key is a list, and each runs.
+        Dim keys As IList = If(TypeOf Me.SelectedKeyValue Is IList, CType(Me.SelectedKeyValue, IList), {Me.SelectedKeyValue})
+        For Each key As Object In keys
+            result = rwsb.RunScheduledProcess(CInt(key), True)
+            If result.Result = Interfaces.IMethodResult.MethodResultStatus.OK Then
+                ' Raised only when the run returns OK.
+                RaiseEvent RunNowCompleted()
+            End If
+        Next
 
     End Sub
 

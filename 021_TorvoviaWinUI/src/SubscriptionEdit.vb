@@ -195,9 +195,9 @@ Public Class SubscriptionEdit
     ftpFa = New FtpAccess.FilterArguments
     ' Only active, undeleted FTP accesses in the OtherEmailFileWrite direction are listed. New
     ' entries added from the lookup default to that direction.
-    ftpFa.Active = "=" & True
-    ftpFa.DeletedDate = "=" & Torvovia.Interfaces.Constants.EmptyDateValue
-    ftpFa.FtpAccessDirectionId = "=" & CStr(CInt(FtpAccessDirection.FtpAccessDirectionIndex.OtherEmailFileWrite))
+    ftpFa.Active("=") = True
+    ftpFa.DeletedDate("=") = Torvovia.Interfaces.Constants.EmptyDateValue
+    ftpFa.FtpAccessDirectionId("=") = CInt(FtpAccessDirection.FtpAccessDirectionIndex.OtherEmailFileWrite)
 
     With CmbFTPAccessId
       .Init(New FtpAccess(mSysArgs) With {.EditUIFormat = FtpAccessDirection.FtpAccessDirectionIndex.OtherEmailFileWrite}, ftpFa)

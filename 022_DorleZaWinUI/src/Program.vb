@@ -31,6 +31,8 @@ Public Module Program
         If result = StartUp.StartUpResult.End Then Return 0
 
         Dim winApp As New Torvovia.WinUI.Application(startUpArgs.RadApp)
+        ' Report criteria work out their rolling date ranges ("Today", "Last Week") through this handler.
+        Torvovia.Core.ReportDataFactory.InitHandler()
         If startUp.CommandLineOptions.process_schedule Then
             winApp.RunScheduledProcesses(cmdArgs)
             Return 0

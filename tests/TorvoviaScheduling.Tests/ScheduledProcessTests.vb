@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
 Imports Xunit
@@ -147,5 +148,42 @@ Public Class ScheduledProcessTests
         Assert.StartsWith("App Log Report", csv)
         Assert.Contains("ScheduledReportKey", csv)
     End Sub
+
+    <Fact>
+    Public Sub RunNowOnTheScheduleListRunsTheSelectedProcessWhateverItsNextDue()
+        Dim schedule As ScheduleProcess = SaveDailySchedule("Run from the list", Date.Now.AddDays(1), 1)
+        Dim winApp As New Torvovia.WinUI.Application(_app)
+        ' An error the list reports comes as a modal dialog: note its text and close it.
+        Dim errors As New List(Of String)
+        Dim watcher As New Timer With {.Interval = 200}
+        AddHandler watcher.Tick, Sub()
+                                     For Each f In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                                         errors.Add(String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
+                                         f.DialogResult = DialogResult.Cancel
+                                     Next
+                                 End Sub
+        watcher.Start()
+        ' The Scheduling nav item opens this list with several rows selectable.
+        Using host As New Form
+            Dim list As New Torvovia.WinUI.ScheduleProcessListControl With {.Dock = DockStyle.Fill, .AllowMultiSelect = True}
+            host.Controls.Add(list)
+            host.Show()
+            list.Init(_app.SysArgs)
+            list.RefreshData()
+            list.GridView.FocusedRowHandle = list.GridView.LocateByValue("ScheduleProcessId", schedule.ScheduleProcessId)
+            list.GridView.SelectRow(list.GridView.FocusedRowHandle)
+            RunNowButton(list).PerformClick()
+        End Using
+        watcher.Stop()
+
+        Assert.Empty(errors)
+        Dim logs = New ScheduleLog(_app.SysArgs).ListAsScheduleLogsByScheduleProcessId(schedule.ScheduleProcessId, Date.Now)
+        Assert.Equal({"Process completed"}, logs.Select(Function(l) l.Information))
+    End Sub
+
+    Private Shared Function RunNowButton(parent As Control) As Button
+        Return If(parent.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text = "Run Now"),
+                  parent.Controls.Cast(Of Control)().Select(Function(c) RunNowButton(c)).FirstOrDefault(Function(b) b IsNot Nothing))
+    End Function
 
 End Class

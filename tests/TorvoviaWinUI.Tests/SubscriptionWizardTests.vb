@@ -13,7 +13,7 @@ Imports Xunit
 Public Class SubscriptionWizardTests
 
     <Fact>
-    Public Sub TheWizardOpensOnANewSubscriptionAndItsFinishSavesAReportSubscriptionToAFolder()
+    Public Sub TheWizardOpensOnANewSubscriptionItsFinishSavesAReportSubscriptionToAFolderAndEditReopensIt()
         Dim coreApp As New CoreApplication(
             $"Data Source=127.0.0.1,1433;Initial Catalog=UiTest{Guid.NewGuid().ToString("N").Substring(0, 8)};User ID=sa;Password=sa", False)
         Assert.True(coreApp.Login("admin", "admin", False))
@@ -43,6 +43,12 @@ Public Class SubscriptionWizardTests
         Assert.Equal(IMethodResult.MethodResultStatus.Success, output.OpenRecordBySubscriptionId(CInt(subscription.ID)).Result)
         Assert.Equal(CInt(Constants.DeliveryMethodIndex.FileSystem), output.DeliveryMethodId)
         Assert.Equal(folder, output.DeliveryPath)
+
+        ' The list's Edit opens the saved subscription.
+        Using edit As New Torvovia.WinUI.SubscriptionEdit(coreApp.SysArgs)
+            edit.OpenForm(CInt(subscription.ID))
+            Assert.True(edit.Visible)
+        End Using
     End Sub
 
 End Class

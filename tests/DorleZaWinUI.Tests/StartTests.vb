@@ -14,19 +14,7 @@ Public Class StartTests
             $"Data Source=127.0.0.1,1433;Initial Catalog=StartTest{Guid.NewGuid().ToString("N").Substring(0, 8)};User ID=sa;Password=sa", False)
         Assert.True(coreApp.Login("torvovia", "torvovia", False))
         Dim winApp As New Torvovia.WinUI.Application(coreApp)
-        ' Any error the screens report comes as a modal dialog: note it and close it.
-        Dim errors As New List(Of String)
-        Dim watcher As New Timer With {.Interval = 200}
-        AddHandler watcher.Tick, Sub()
-                                     For Each f As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().ToList()
-                                         If f.Modal Then
-                                             errors.Add(f.GetType().Name & ": " & String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
-                                             f.DialogResult = DialogResult.Cancel
-                                         End If
-                                     Next
-                                 End Sub
-        watcher.Start()
-
+        Dim dialogs As New DialogWatcher()
         Using main As New DorleZaWinUI.MainForm(winApp, coreApp.SysArgs)
             main.Show()
             Dim nav As NavBarControl = main.Controls.OfType(Of NavBarControl)().Single()
@@ -51,8 +39,8 @@ Public Class StartTests
             Next
             Assert.Equal(3, System.Windows.Forms.Application.OpenForms.OfType(Of Torvovia.WinUI.ReportForm)().Count())
         End Using
-        watcher.Stop()
-        Assert.Empty(errors)
+        dialogs.Dispose()
+        Assert.Empty(dialogs.Texts)
     End Sub
 
 End Class

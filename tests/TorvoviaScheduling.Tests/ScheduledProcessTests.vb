@@ -153,16 +153,7 @@ Public Class ScheduledProcessTests
     Public Sub RunNowOnTheScheduleListRunsTheSelectedProcessWhateverItsNextDue()
         Dim schedule As ScheduleProcess = SaveDailySchedule("Run from the list", Date.Now.AddDays(1), 1)
         Dim winApp As New Torvovia.WinUI.Application(_app)
-        ' An error the list reports comes as a modal dialog: note its text and close it.
-        Dim errors As New List(Of String)
-        Dim watcher As New Timer With {.Interval = 200}
-        AddHandler watcher.Tick, Sub()
-                                     For Each f In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-                                         errors.Add(String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
-                                         f.DialogResult = DialogResult.Cancel
-                                     Next
-                                 End Sub
-        watcher.Start()
+        Dim dialogs As New DialogWatcher()
         ' The Scheduling nav item opens this list with several rows selectable.
         Using host As New Form
             Dim list As New Torvovia.WinUI.ScheduleProcessListControl With {.Dock = DockStyle.Fill, .AllowMultiSelect = True}
@@ -174,9 +165,9 @@ Public Class ScheduledProcessTests
             list.GridView.SelectRow(list.GridView.FocusedRowHandle)
             RunNowButton(list).PerformClick()
         End Using
-        watcher.Stop()
+        dialogs.Dispose()
 
-        Assert.Empty(errors)
+        Assert.Empty(dialogs.Texts)
         Dim logs = New ScheduleLog(_app.SysArgs).ListAsScheduleLogsByScheduleProcessId(schedule.ScheduleProcessId, Date.Now)
         Assert.Equal({"Process completed"}, logs.Select(Function(l) l.Information))
     End Sub

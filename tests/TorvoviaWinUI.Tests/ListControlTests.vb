@@ -82,23 +82,14 @@ Public Class ListControlTests
             $"Data Source=127.0.0.1,1433;Initial Catalog=UiTest{Guid.NewGuid().ToString("N").Substring(0, 8)};User ID=sa;Password=sa", False)
         Assert.True(coreApp.Login("admin", "admin", False))
         Dim winApp As New Torvovia.WinUI.Application(coreApp)
-        ' An error the list reports comes as a modal dialog: note its text and close it.
-        Dim errors As New List(Of String)
-        Dim watcher As New Timer With {.Interval = 200}
-        AddHandler watcher.Tick, Sub()
-                                     For Each f In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-                                         errors.Add(String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
-                                         f.DialogResult = DialogResult.Cancel
-                                     Next
-                                 End Sub
-        watcher.Start()
+        Dim dialogs As New DialogWatcher()
 
         Assert.True(winApp.ShowByNavControlItemTag("MetricActivities"))
         Dim list = System.Windows.Forms.Application.OpenForms.OfType(Of Torvovia.WinUI.WelteLix.GenericListForm)().Single().GenericListControl
         list.RecordNew()
         list.RecordChange()
-        watcher.Stop()
-        Assert.Empty(errors)
+        dialogs.Dispose()
+        Assert.Empty(dialogs.Texts)
         ' The seeded activities are listed by name, and the first is focused.
         Assert.Equal({"Add Application Metric Activity", "Application Metric Activity: Closed"},
                      System.Windows.Forms.Application.OpenForms.OfType(Of Torvovia.WinUI.WelteLix.GenericEditForm)().Select(Function(f) f.Text))

@@ -262,7 +262,8 @@ Partial Public Class ScheduleProcess
     ''' window when repeating is on); a process with no further run, or past its expiry, is disabled.
     ''' </summary>
     Public Sub CalcNextDue()
-        Dim after As Date = If(LastRun > Now, LastRun, Now)
+        ' A process that has never run holds the empty date (EmptyDateValue) as its last run.
+        Dim after As Date = If(LastRun > Now AndAlso LastRun <> EmptyDateValue, LastRun, Now)
         Dim nextRun As Date? = Nothing
         If RepeatTaskEnabled AndAlso RepeatTaskEvery > 0 AndAlso NextDue <> EmptyDateValue Then
             Dim dayStart As Date = NextDue.Date.Add(StartDateTime.TimeOfDay)
@@ -410,7 +411,6 @@ Partial Public Class ScheduleProcess
         Next
         mDataTable.Columns("ProcessEnabled").DefaultValue = True
         mDataTable.Columns("StartDateTime").DefaultValue = Now
-        mDataTable.Columns("LastRun").DefaultValue = System.Data.SqlTypes.SqlDateTime.MinValue.Value
     End Sub
     Public Overrides Sub AddNew()
         MyBase.AddNew()

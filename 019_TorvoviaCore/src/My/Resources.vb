@@ -9,7 +9,8 @@ Namespace My.Resources
         ''' <summary>
         ''' Report groups (NodeType 1), their report criteria controls (2) and the criteria saved for them (3),
         ''' as ID/ParentID rows for the report menu tree. {0} takes an extra condition on
-        ''' Core.ReportCriteriaGroup; @AppUserID and @IsAdmin choose whose saved criteria are listed.
+        ''' Core.ReportCriteriaGroup; @AppUserID and @IsAdmin choose whose saved criteria are listed, and
+        ''' criteria saved for no user (AppUserId 0) are listed to everyone.
         ''' </summary>
         Friend ReadOnly Property SQL_ReportMenuControlTreeDataSource As String =
             "SELECT Core.ReportCriteriaGroup.ReportCriteriaGroupID AS ID, NULL AS ParentID, Core.ReportCriteriaGroup.ReportCriteriaGroupName AS ReportName, 1 AS NodeType, Core.ReportCriteriaGroup.ReportCriteriaGroupSortOrder AS SortOrder, 0 AS ImageIndex " &
@@ -20,7 +21,7 @@ Namespace My.Resources
             "UNION ALL SELECT Core.ReportCriteriaControlFilterArgument.ReportCriteriaControlFilterArgumentID, Core.ReportCriteriaControlFilterArgument.ReportCriteriaControlID, Core.ReportCriteriaControlFilterArgument.CriteriaName, 3, 0, 0 " &
             "FROM Core.ReportCriteriaControlFilterArgument INNER JOIN Core.ReportCriteriaControl ON Core.ReportCriteriaControlFilterArgument.ReportCriteriaControlID = Core.ReportCriteriaControl.ReportCriteriaControlID " &
             "INNER JOIN Core.ReportCriteriaGroup ON Core.ReportCriteriaControl.ReportCriteriaGroupID = Core.ReportCriteriaGroup.ReportCriteriaGroupID " &
-            "WHERE Core.ReportCriteriaControlFilterArgument.DeletedDate > GETDATE() AND (Core.ReportCriteriaControlFilterArgument.AppUserId = @AppUserID OR @IsAdmin = 1) {0} " &
+            "WHERE Core.ReportCriteriaControlFilterArgument.DeletedDate > GETDATE() AND (Core.ReportCriteriaControlFilterArgument.AppUserId IN (@AppUserID, 0) OR @IsAdmin = 1) {0} " &
             "ORDER BY NodeType, SortOrder, ReportName"
 
         ''' <summary>

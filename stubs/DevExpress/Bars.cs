@@ -129,6 +129,7 @@ namespace DevExpress.XtraBars
             {
                 var sb = new ToolStripSplitButton(Caption, ImageOptions.Image) { DropDown = menu };
                 Init(sb);
+                sb.DropDownOpening += (s, e) => ((PopupMenu)DropDownControl).RefillDropDown(menu);
                 if (ActAsDropDown) sb.ButtonClick += (s, e) => sb.ShowDropDown(); else sb.ButtonClick += (s, e) => OnClick(null);
                 return sb;
             }
@@ -453,11 +454,22 @@ namespace DevExpress.XtraBars
         internal ContextMenuStrip CreateDropDown()
         {
             var m = new ContextMenuStrip();
-            if (ShowCaption && !string.IsNullOrEmpty(MenuCaption)) { m.Items.Add(new ToolStripLabel(MenuCaption) { Font = new Font(m.Font, FontStyle.Bold) }); m.Items.Add(new ToolStripSeparator()); }
-            LinksInfo.Fill(m.Items, LinksPersistInfo, true);
+            FillDropDown(m);
             m.Opening += (s, e) => Popup?.Invoke(this, EventArgs.Empty);
             m.Closed += (s, e) => CloseUp?.Invoke(this, EventArgs.Empty);
             return m;
+        }
+        void FillDropDown(ToolStripDropDown m)
+        {
+            m.Items.Clear();
+            if (ShowCaption && !string.IsNullOrEmpty(MenuCaption)) { m.Items.Add(new ToolStripLabel(MenuCaption) { Font = new Font(m.Font, FontStyle.Bold) }); m.Items.Add(new ToolStripSeparator()); }
+            LinksInfo.Fill(m.Items, LinksPersistInfo, true);
+        }
+        // A button's drop-down asks again each time it opens, as the owner may fill the menu in BeforePopup.
+        internal void RefillDropDown(ToolStripDropDown m)
+        {
+            var ce = new CancelEventArgs(); BeforePopup?.Invoke(this, ce);
+            if (!ce.Cancel) FillDropDown(m);
         }
         public void ShowPopup(Point screenPoint)
         {

@@ -555,6 +555,8 @@ namespace DevExpress.XtraBars.Ribbon
             base.OnCreateControl();
             strip.Items.Clear();
             foreach (var g in Pages.Where(p => p.Visible).SelectMany(p => p.Groups).Where(g => g.Visible)) { if (strip.Items.Count > 0) strip.Items.Add(new ToolStripSeparator()); LinksInfo.Fill(strip.Items, g.Links, false); }
+            // A ribbon shows each button's caption under its picture.
+            foreach (ToolStripItem i in strip.Items) if (!(i is ToolStripSeparator)) { i.DisplayStyle = ToolStripItemDisplayStyle.ImageAndText; i.TextImageRelation = TextImageRelation.ImageAboveText; }
             Visible = strip.Items.Count > 0 && Visible;
         }
         public void BeginInit() { }

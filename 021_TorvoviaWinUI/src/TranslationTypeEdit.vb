@@ -661,6 +661,8 @@ Public Class TranslationTypeEdit : Inherits BaseForms.BaseEditForm
                 Case "TranslationType"
                     Select Case action
                         Case Interfaces.IObjectEvents.zalbeRexAction.Update
+                            ' As in the user edit: this form's own save, still dirty, is not an update from elsewhere.
+                            If IsDirty Then Exit Sub
                             If TypeOf values Is IList Then
                                 ' The form closes only when its own Id is among the changed Ids.
                                 If (CType(values, List(Of Object)).Any(Function(thisId As Object) mKeyValue.Equals(thisId))) = False Then Exit Sub

@@ -135,6 +135,29 @@ Public Class ListControlTests
         Assert.Equal({"AppUserGroup"}, heard)
     End Sub
 
+    <Fact>
+    Public Sub ATranslationTypeEditStaysOpenAfterItsOwnSavesWithoutAskingToSaveAgain()
+        Dim coreApp As New CoreApplication(
+            $"Data Source=127.0.0.1,1433;Initial Catalog=UiTest{Guid.NewGuid().ToString("N").Substring(0, 8)};User ID=sa;Password=sa", False)
+        Assert.True(coreApp.Login("torvovia", "torvovia", False))
+        Dim winApp As New Torvovia.WinUI.Application(coreApp)
+        Dim dialogs As New DialogWatcher()
+
+        Using edit As New Torvovia.WinUI.TranslationTypeEdit(coreApp.SysArgs)
+            edit.OpenForm(0)
+            edit.TranslationTypeDescription = "Spanish"
+            edit.CultureName = "es-ES"
+            Assert.True(edit.SaveRecord())
+            ' The save broadcasts an update of this type; only an update from elsewhere closes the form.
+            edit.TranslationTypeDescription = "Spanish (Spain)"
+            Assert.True(edit.SaveRecord())
+            System.Windows.Forms.Application.DoEvents()
+            dialogs.Dispose()
+            Assert.False(edit.IsDisposed)
+        End Using
+        Assert.Empty(dialogs.Texts)
+    End Sub
+
     Friend Shared Function FindControls(Of T As Control)(parent As Control) As IEnumerable(Of T)
         Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) If(TypeOf c Is T, {DirectCast(c, T)}, FindControls(Of T)(c)))
     End Function

@@ -141,13 +141,13 @@ namespace DevExpress.XtraGrid.Views.Base
             {
                 DataGridViewColumn dc;
                 var edit = c.ColumnEdit;
-                if (edit is RepositoryItemCheckEdit ce) dc = new DataGridViewCheckBoxColumn { ThreeState = ce.AllowGrayed, TrueValue = ce.ValueChecked, FalseValue = ce.ValueUnchecked };
+                if (edit is RepositoryItemCheckEdit ce) dc = new DataGridViewCheckBoxColumn { CellTemplate = new KeepCheckCell(), ThreeState = ce.AllowGrayed, TrueValue = ce.ValueChecked, FalseValue = ce.ValueUnchecked };
                 else if (edit is RepositoryItemLookUpEditBase le && le.DataSource != null)
-                    dc = new DataGridViewComboBoxColumn { DataSource = le.GetList(), DisplayMember = le.DisplayMember, ValueMember = le.ValueMember, DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing, FlatStyle = FlatStyle.Flat };
-                else if (edit is RepositoryItemComboBox cb && !(edit is RepositoryItemImageComboBox)) { var cc = new DataGridViewComboBoxColumn { DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing, FlatStyle = FlatStyle.Flat }; foreach (var i in cb.Items) cc.Items.Add(i); dc = cc; }
-                else if (edit == null && (c.ColumnType == typeof(bool) || c.ColumnType == typeof(bool?))) dc = new DataGridViewCheckBoxColumn();
+                    dc = new DataGridViewComboBoxColumn { CellTemplate = new KeepComboCell(), DataSource = le.GetList(), DisplayMember = le.DisplayMember, ValueMember = le.ValueMember, DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing, FlatStyle = FlatStyle.Flat };
+                else if (edit is RepositoryItemComboBox cb && !(edit is RepositoryItemImageComboBox)) { var cc = new DataGridViewComboBoxColumn { CellTemplate = new KeepComboCell(), DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing, FlatStyle = FlatStyle.Flat }; foreach (var i in cb.Items) cc.Items.Add(i); dc = cc; }
+                else if (edit == null && (c.ColumnType == typeof(bool) || c.ColumnType == typeof(bool?))) dc = new DataGridViewCheckBoxColumn { CellTemplate = new KeepCheckCell() };
                 else if (edit == null && (c.ColumnType == typeof(byte[]) || typeof(Image).IsAssignableFrom(c.ColumnType))) dc = new DataGridViewImageColumn { ImageLayout = DataGridViewImageCellLayout.Zoom, CellTemplate = new PictureCell() };
-                else dc = new DataGridViewTextBoxColumn();
+                else dc = new DataGridViewTextBoxColumn { CellTemplate = new KeepTextCell() };
                 dc.Name = string.IsNullOrEmpty(c.Name) ? c.FieldName : c.Name;
                 dc.DataPropertyName = c.UnboundType == UnboundColumnType.Bound ? c.FieldName : "";
                 dc.HeaderText = string.IsNullOrEmpty(c.Caption) ? c.FieldName : c.Caption;
@@ -571,6 +571,27 @@ namespace DevExpress.Utils
         public string PreviousVersion { get; }
     }
     public delegate void LayoutAllowEventHandler(object sender, LayoutAllowEventArgs e);
+
+    // Mono's DataGridView writes the editor's value back into the bound row whenever an edit ends, changed or not
+    // (EditOnEnter puts every visited cell in edit), and a DataRow given any value, even its own, turns Modified.
+    // These cells skip that write when the user did not change the cell, so a visit leaves the row Unchanged.
+    static class KeepUnchanged
+    {
+        // Mono leaves IsCurrentCellDirty false while the user types, so the test is on the value itself.
+        internal static bool Skip(DataGridViewCell cell, object oldValue, object value) => cell.DataGridView != null && (Equals(oldValue, value) || oldValue is DBNull && value == null);
+    }
+    class KeepTextCell : DataGridViewTextBoxCell
+    {
+        protected override bool SetValue(int rowIndex, object value) => !KeepUnchanged.Skip(this, GetValue(rowIndex), value) && base.SetValue(rowIndex, value);
+    }
+    class KeepCheckCell : DataGridViewCheckBoxCell
+    {
+        protected override bool SetValue(int rowIndex, object value) => !KeepUnchanged.Skip(this, GetValue(rowIndex), value) && base.SetValue(rowIndex, value);
+    }
+    class KeepComboCell : DataGridViewComboBoxCell
+    {
+        protected override bool SetValue(int rowIndex, object value) => !KeepUnchanged.Skip(this, GetValue(rowIndex), value) && base.SetValue(rowIndex, value);
+    }
 
     // A picture cell: bytes that are no image (a row version, say) show blank, as a picture editor does.
     class PictureCell : DataGridViewImageCell

@@ -2194,11 +2194,15 @@ Partial Public Class AppUser
         Dim client As New SmtpClient
 
         With client
+            Dim appRegistry As New AppRegistry(mSysArgs, mDbTransaction)
             If SmtpServer <> "" Then
                 .Host = SmtpServer
             Else
-                .Host = New AppRegistry(mSysArgs, mDbTransaction).SmtpServer
+                .Host = appRegistry.SmtpServer
             End If
+            ' The port and SSL of the settings' SMTP page.
+            .Port = appRegistry.SmtpPort
+            .EnableSsl = appRegistry.MailUseSsl
             ' Credentials are attached only when a user name is set. Otherwise the client's
             ' defaults apply.
             If SMTPUserName <> "" Then

@@ -34,6 +34,8 @@ Public Class RenreLorSchedule
 
         With mySMTPClient
             .Host = myAppRegistry.SmtpServer
+            .Port = myAppRegistry.SmtpPort
+            .EnableSsl = myAppRegistry.MailUseSsl
             ' Without UserEmailRequired, the client sends with the running process's Windows
             ' credentials. With it, it logs in as the scheduling sender address.
             .UseDefaultCredentials = Not (myAppRegistry.UserEmailRequired)

@@ -117,11 +117,13 @@ Public Class ReportPreviewForm
         Dim pdfFile As String = Path.Combine(Path.GetTempPath(), String.Join("_", title.Split(Path.GetInvalidFileNameChars())) & ".pdf")
         rpt.CreateDocument()
         rpt.PrintingSystem.ExportToPdf(pdfFile)
-        Dim message As New System.Net.Mail.MailMessage With {.Subject = title}
-        message.Attachments.Add(New System.Net.Mail.Attachment(pdfFile))
-        Dim form As New EmailForm(sysArgs)
-        If formIcon IsNot Nothing Then form.Icon = formIcon
-        form.OpenForm(sysArgs.AppUserId, message, True)
+        ' The form is modal; disposing the message then lets the next e-mail write the file again.
+        Using message As New System.Net.Mail.MailMessage With {.Subject = title}
+            message.Attachments.Add(New System.Net.Mail.Attachment(pdfFile))
+            Dim form As New EmailForm(sysArgs)
+            If formIcon IsNot Nothing Then form.Icon = formIcon
+            form.OpenForm(sysArgs.AppUserId, message, True)
+        End Using
     End Sub
 
 End Class

@@ -172,6 +172,73 @@ Public Class ScheduledProcessTests
         Assert.Equal({"Process completed"}, logs.Select(Function(l) l.Information))
     End Sub
 
+    <Fact>
+    Public Sub ADueReportSubscriptionByEmailIsSentThroughTheSmtpPortOfTheSettings()
+        ' A one-message SMTP server in the test, on a port of its own, keeps what it is sent.
+        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        listener.Start()
+        Dim received As Threading.Tasks.Task(Of String) = Threading.Tasks.Task.Run(
+            Function()
+                Using client = listener.AcceptTcpClient(), stream = client.GetStream(),
+                      reader As New IO.StreamReader(stream), writer As New IO.StreamWriter(stream) With {.AutoFlush = True, .NewLine = vbCrLf}
+                    Dim data As New Text.StringBuilder
+                    writer.WriteLine("220 sink")
+                    Do
+                        Dim line As String = reader.ReadLine()
+                        If line Is Nothing OrElse line.StartsWith("QUIT") Then Exit Do
+                        If line.StartsWith("DATA") Then
+                            writer.WriteLine("354 go on")
+                            Do
+                                line = reader.ReadLine()
+                                If line = "." Then Exit Do
+                                data.AppendLine(line)
+                            Loop
+                        End If
+                        writer.WriteLine("250 ok")
+                    Loop
+                    writer.WriteLine("221 bye")
+                    Return data.ToString()
+                End Using
+            End Function)
+        Dim settings As New AppRegistry(_app.SysArgs)
+        settings.SmtpServer = "127.0.0.1"
+        settings.SmtpPort = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
+        settings.SchedulingSendersEmailAddress = "scheduler@packhouse.test"
+        ' Mono's SmtpClient has no default credentials, so the sender's are given.
+        settings.UserEmailRequired = True
+
+        Dim subscription As New Subscription(_app.SysArgs)
+        subscription.AddNew()
+        subscription.SubscriptionName = "App log by e-mail"
+        subscription.SubscriptionTypeId = Constants.SubscriptionTypeIndex.Report
+        subscription.RadProcessID = New Guid(Torvovia.WinUI.AppLogReportCriteria.REPORT_CRITERIA_CONTROL_GUID_STRING)
+        subscription.LogEnabled = True
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, subscription.SaveRecord().Result)
+        Dim output As New OutputSubscription(_app.SysArgs)
+        output.AddNew()
+        output.SubscriptionId = CInt(subscription.ID)
+        output.DataFormatId = Constants.OutputSubscriptionDataFormatIndex.Generic
+        output.DeliveryMethodId = Constants.DeliveryMethodIndex.Email
+        output.DeliveryFormatId = Constants.DeliveryFormatIndex.CSV
+        output.EmailAddress = "grower@packhouse.test"
+        output.FilenameFormat = "applog"
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, output.SaveRecord().Result)
+        Dim now As Date = Date.Now
+        Dim schedule As ScheduleProcess = SaveSchedule(CInt(subscription.ID), now.Date.AddHours(now.Hour).AddMinutes(now.Minute).AddSeconds(now.Second + 2), 1)
+        Threading.Thread.Sleep(3000)
+
+        Dim winApp As New Torvovia.WinUI.Application(_app)
+        winApp.RunScheduledProcesses({"/process_schedule", "/u", "admin", "/p", "admin"})
+        listener.Stop()
+
+        Dim logs = New ScheduleLog(_app.SysArgs).ListAsScheduleLogsByScheduleProcessId(schedule.ScheduleProcessId, Date.Now)
+        Assert.Equal({"Process completed"}, logs.Select(Function(l) l.Information))
+        Assert.True(received.Wait(TimeSpan.FromSeconds(5)))
+        Assert.Contains("To: grower@packhouse.test", received.Result)
+        Assert.Contains("Subject: App log by e-mail", received.Result)
+        Assert.Matches("filename=""?applog_\d{6}_\d{6}\.csv", received.Result)
+    End Sub
+
     Private Shared Function RunNowButton(parent As Control) As Button
         Return If(parent.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text = "Run Now"),
                   parent.Controls.Cast(Of Control)().Select(Function(c) RunNowButton(c)).FirstOrDefault(Function(b) b IsNot Nothing))

@@ -42,6 +42,32 @@ Public Class ScheduledProcessTests
         Return schedule
     End Function
 
+    ''' <summary>
+    ''' An App Log report subscription, as CSV named "applog", delivered as the caller sets it, with
+    ''' a daily schedule that falls due two seconds from now; returns once it is due.
+    ''' </summary>
+    Private Shared Function SaveDueAppLogSubscription(name As String, setDelivery As Action(Of OutputSubscription)) As ScheduleProcess
+        Dim subscription As New Subscription(_app.SysArgs)
+        subscription.AddNew()
+        subscription.SubscriptionName = name
+        subscription.SubscriptionTypeId = Constants.SubscriptionTypeIndex.Report
+        subscription.RadProcessID = New Guid(Torvovia.WinUI.AppLogReportCriteria.REPORT_CRITERIA_CONTROL_GUID_STRING)
+        subscription.LogEnabled = True
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, subscription.SaveRecord().Result)
+        Dim output As New OutputSubscription(_app.SysArgs)
+        output.AddNew()
+        output.SubscriptionId = CInt(subscription.ID)
+        output.DataFormatId = Constants.OutputSubscriptionDataFormatIndex.Generic
+        output.DeliveryFormatId = Constants.DeliveryFormatIndex.CSV
+        output.FilenameFormat = "applog"
+        setDelivery(output)
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, output.SaveRecord().Result)
+        Dim now As Date = Date.Now
+        Dim schedule As ScheduleProcess = SaveSchedule(CInt(subscription.ID), now.Date.AddHours(now.Hour).AddMinutes(now.Minute).AddSeconds(now.Second + 2), 1)
+        Threading.Thread.Sleep(3000)
+        Return schedule
+    End Function
+
     Private Shared Function Reopened(schedule As ScheduleProcess) As ScheduleProcess
         Dim again As New ScheduleProcess(_app.SysArgs)
         Assert.Equal(IMethodResult.MethodResultStatus.Success, again.OpenRecord(schedule.ID).Result)
@@ -119,25 +145,10 @@ Public Class ScheduledProcessTests
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "sched" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(folder)
         AppLog.WriteAppLog(_app.SysArgs, "Test", "ScheduledReportKey", "written before the run", 1.5, False)
-        Dim subscription As New Subscription(_app.SysArgs)
-        subscription.AddNew()
-        subscription.SubscriptionName = "App log to a folder"
-        subscription.SubscriptionTypeId = Constants.SubscriptionTypeIndex.Report
-        subscription.RadProcessID = New Guid(Torvovia.WinUI.AppLogReportCriteria.REPORT_CRITERIA_CONTROL_GUID_STRING)
-        subscription.LogEnabled = True
-        Assert.Equal(IMethodResult.MethodResultStatus.Success, subscription.SaveRecord().Result)
-        Dim output As New OutputSubscription(_app.SysArgs)
-        output.AddNew()
-        output.SubscriptionId = CInt(subscription.ID)
-        output.DataFormatId = Constants.OutputSubscriptionDataFormatIndex.Generic
-        output.DeliveryMethodId = Constants.DeliveryMethodIndex.FileSystem
-        output.DeliveryFormatId = Constants.DeliveryFormatIndex.CSV
-        output.DeliveryPath = folder
-        output.FilenameFormat = "applog"
-        Assert.Equal(IMethodResult.MethodResultStatus.Success, output.SaveRecord().Result)
-        Dim now As Date = Date.Now
-        Dim schedule As ScheduleProcess = SaveSchedule(CInt(subscription.ID), now.Date.AddHours(now.Hour).AddMinutes(now.Minute).AddSeconds(now.Second + 2), 1)
-        Threading.Thread.Sleep(3000)
+        Dim schedule As ScheduleProcess = SaveDueAppLogSubscription("App log to a folder", Sub(output)
+                                                                                          output.DeliveryMethodId = Constants.DeliveryMethodIndex.FileSystem
+                                                                                          output.DeliveryPath = folder
+                                                                                      End Sub)
 
         Dim winApp As New Torvovia.WinUI.Application(_app)
         winApp.RunScheduledProcesses({"/process_schedule", "/u", "admin", "/p", "admin"})
@@ -207,25 +218,10 @@ Public Class ScheduledProcessTests
         ' Mono's SmtpClient has no default credentials, so the sender's are given.
         settings.UserEmailRequired = True
 
-        Dim subscription As New Subscription(_app.SysArgs)
-        subscription.AddNew()
-        subscription.SubscriptionName = "App log by e-mail"
-        subscription.SubscriptionTypeId = Constants.SubscriptionTypeIndex.Report
-        subscription.RadProcessID = New Guid(Torvovia.WinUI.AppLogReportCriteria.REPORT_CRITERIA_CONTROL_GUID_STRING)
-        subscription.LogEnabled = True
-        Assert.Equal(IMethodResult.MethodResultStatus.Success, subscription.SaveRecord().Result)
-        Dim output As New OutputSubscription(_app.SysArgs)
-        output.AddNew()
-        output.SubscriptionId = CInt(subscription.ID)
-        output.DataFormatId = Constants.OutputSubscriptionDataFormatIndex.Generic
-        output.DeliveryMethodId = Constants.DeliveryMethodIndex.Email
-        output.DeliveryFormatId = Constants.DeliveryFormatIndex.CSV
-        output.EmailAddress = "grower@packhouse.test"
-        output.FilenameFormat = "applog"
-        Assert.Equal(IMethodResult.MethodResultStatus.Success, output.SaveRecord().Result)
-        Dim now As Date = Date.Now
-        Dim schedule As ScheduleProcess = SaveSchedule(CInt(subscription.ID), now.Date.AddHours(now.Hour).AddMinutes(now.Minute).AddSeconds(now.Second + 2), 1)
-        Threading.Thread.Sleep(3000)
+        Dim schedule As ScheduleProcess = SaveDueAppLogSubscription("App log by e-mail", Sub(output)
+                                                                                        output.DeliveryMethodId = Constants.DeliveryMethodIndex.Email
+                                                                                        output.EmailAddress = "grower@packhouse.test"
+                                                                                    End Sub)
 
         Dim winApp As New Torvovia.WinUI.Application(_app)
         winApp.RunScheduledProcesses({"/process_schedule", "/u", "admin", "/p", "admin"})

@@ -174,7 +174,7 @@ Public Class ScheduledProcessTests
             list.RefreshData()
             list.GridView.FocusedRowHandle = list.GridView.LocateByValue("ScheduleProcessId", schedule.ScheduleProcessId)
             list.GridView.SelectRow(list.GridView.FocusedRowHandle)
-            RunNowButton(list).PerformClick()
+            FindControls(Of Button)(list).Single(Function(b) b.Text = "Run Now").PerformClick()
         End Using
         dialogs.Dispose()
 
@@ -234,10 +234,5 @@ Public Class ScheduledProcessTests
         Assert.Contains("Subject: App log by e-mail", received.Result)
         Assert.Matches("filename=""?applog_\d{6}_\d{6}\.csv", received.Result)
     End Sub
-
-    Private Shared Function RunNowButton(parent As Control) As Button
-        Return If(parent.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text = "Run Now"),
-                  parent.Controls.Cast(Of Control)().Select(Function(c) RunNowButton(c)).FirstOrDefault(Function(b) b IsNot Nothing))
-    End Function
 
 End Class

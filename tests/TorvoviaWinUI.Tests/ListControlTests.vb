@@ -158,8 +158,4 @@ Public Class ListControlTests
         Assert.Empty(dialogs.Texts)
     End Sub
 
-    Friend Shared Function FindControls(Of T As Control)(parent As Control) As IEnumerable(Of T)
-        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) If(TypeOf c Is T, {DirectCast(c, T)}, FindControls(Of T)(c)))
-    End Function
-
 End Class

@@ -29,9 +29,9 @@ Public Class SubscriptionWizardTests
         wizard.DeliveryPath = folder
 
         ' The last page checks the entries and enables Finish, which saves and closes the wizard.
-        Dim pages As WizardControl = ListControlTests.FindControls(Of WizardControl)(wizard).Single()
+        Dim pages As WizardControl = FindControls(Of WizardControl)(wizard).Single()
         pages.SelectedPage = pages.Pages.Last()
-        Dim finish As WizardButton = ListControlTests.FindControls(Of WizardButton)(pages).Single(Function(b) b.Text = "&Finish")
+        Dim finish As WizardButton = FindControls(Of WizardButton)(pages).Single(Function(b) b.Text = "&Finish")
         Assert.True(finish.Enabled, wizard.SummaryDetails)
         finish.PerformClick()
         Assert.True(wizard.IsDisposed)

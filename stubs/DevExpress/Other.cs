@@ -61,11 +61,13 @@ namespace DevExpress.XtraWizard
         // The buttons are the control's own children, as callers look for them there; the strip keeps the pages above them.
         readonly Panel buttonStrip = new Panel { Dock = DockStyle.Bottom, Height = 36 };
         readonly Button back = new WizardButton { Text = "< Back" }, next = new WizardButton { Text = "Next >" }, finish = new WizardButton { Text = "&Finish" }, cancel = new WizardButton { Text = "Cancel" };
+        readonly Button[] buttons;   // right to left, as laid out
         BaseWizardPage selected;
         public WizardControl()
         {
+            buttons = new[] { cancel, finish, next, back };
             Controls.Add(buttonStrip);
-            Controls.AddRange(new Control[] { cancel, finish, next, back });
+            Controls.AddRange(buttons);
             back.Click += (s, e) => Move(-1, PrevClick);
             next.Click += (s, e) => Move(1, NextClick);
             // Finish and Cancel close the window by themselves only when it is shown modally.
@@ -106,7 +108,7 @@ namespace DevExpress.XtraWizard
             foreach (var p in AllPages) p.Visible = p == selected;
             if (selected.Parent != this) Controls.Add(selected);
             selected.BringToFront();
-            foreach (var b in new[] { cancel, finish, next, back }) b.BringToFront();
+            foreach (var b in buttons) b.BringToFront();
             UpdateButtons();
             SelectedPageChanged?.Invoke(this, new WizardPageChangedEventArgs(prev, selected, direction));
         }
@@ -121,7 +123,7 @@ namespace DevExpress.XtraWizard
         {
             base.OnLayout(e);
             int x = ClientSize.Width;
-            foreach (var b in new[] { cancel, finish, next, back })
+            foreach (var b in buttons)
                 if (b.Visible) { x -= b.Width + 6; b.Location = new Point(x, buttonStrip.Top + (buttonStrip.Height - b.Height) / 2); }
         }
         public void BeginInit() { }

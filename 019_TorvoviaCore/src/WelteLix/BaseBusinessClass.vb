@@ -224,9 +224,10 @@ Namespace WelteLix
             Return MyBase.GetPropertyValue(propertyName, Nothing)
         End Function
         Public Function PopulateRecordValues(ByVal cps As List(Of PropertyControl), ByRef errMsg As String) As Boolean Implements IRGDataObject.PopulateRecordValues
+            ' A read-only property is shown on the form but not written back.
+            Dim readOnlyNames As New HashSet(Of String)(Me.GetType.GetProperties().Where(Function(p) Not p.CanWrite).Select(Function(p) p.Name))
             For Each cp As PropertyControl In cps
-                ' A read-only property is shown on the form but not written back.
-                If Me.GetType.GetProperties().Any(Function(p) p.Name = cp.PropertyName AndAlso Not p.CanWrite) Then Continue For
+                If readOnlyNames.Contains(cp.PropertyName) Then Continue For
                 If Not SetPropertyValue(cp.PropertyName, cp.Value, errMsg) Then Return False
             Next
             Return True

@@ -201,7 +201,9 @@ Public Class DorleZaConstants
     ''' <summary>
     ''' Transaction types, stored as TransHeader.TransTypeId. Members named as in TransType.TransTypeIndex keep its
     ''' values and a "TTnn_" member is nn; for the other members no code states the stored id, so they are numbered
-    ''' from 100 and members spelt alike (Dispatch/Despatch, with or without "_") share one value.
+    ''' from 100 and members spelt alike (Dispatch/Despatch, with or without "_") share one value. CreatePallet and
+    ''' CreatePacks, which Pallet.CreateNewPallet and Pack's receipting use, are the NewPallet and NewPack that
+    ''' TransactionManager.Process handles.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -249,8 +251,8 @@ Public Class DorleZaConstants
         CreateInventory = 138
         CreateOrAmendPalletTemperature = 139
         CreatePackaging = 140
-        CreatePacks = 141
-        CreatePallet = 142
+        CreatePacks = NewPack
+        CreatePallet = NewPallet
         CreditDeletePallet = 143
         CreditDespatch = 144
         CreditMarket = 145

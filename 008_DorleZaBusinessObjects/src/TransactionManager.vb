@@ -49,7 +49,9 @@ Partial Public Class TransactionManager
         header.AddNew()
         header.TransTypeId = transType
         header.AppUserId = CInt(mSysArgs.AppUserId)
-        header.ComputerName = computerName
+        ' A header names its device, else this machine, and the program's version (ValidateRecord requires both).
+        header.ComputerName = If(computerName = "", Environment.MachineName, computerName)
+        header.SoftwareVersion = CurrentApplicationVersion()
         header.TransactionDate = Now
         Return header
     End Function

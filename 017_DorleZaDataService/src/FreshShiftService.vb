@@ -32,6 +32,9 @@ Public Class FreshShiftService
             _sysArgs = CType(_seltaRenApp.SysArgs, SystemArguments)
             _seltaRenApp.AutoLogExceptions = True
             _sysArgs.AppUserId = 1 'Need this for the WEBSERVICE.
+            ' The DorleZa business tables go in after Core's, and the module is registered for GetDataObject.
+            Dim installResult As IMethodResult = DorleZaApplication.InstallAndRegister(_sysArgs)
+            If installResult.Result <> IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException(installResult.ErrorMessage)
         End If
     End Sub
 

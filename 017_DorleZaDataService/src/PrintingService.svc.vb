@@ -53,6 +53,9 @@ Partial Public Class PrintingService
             _seltaRenApp.AutoLogExceptions = True
             _sysArgs.AppUserId = 1 ' Use admin user
             _sysArgs.ErrorLoggingIsEnabled = True
+            ' The DorleZa business tables go in after Core's, and the module is registered for GetDataObject.
+            Dim installResult As IMethodResult = DorleZaApplication.InstallAndRegister(_sysArgs)
+            If installResult.Result <> IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException(installResult.ErrorMessage)
 
             NotificationRegistry.Register(_seltaRenApp)
 

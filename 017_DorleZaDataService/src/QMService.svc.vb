@@ -30,6 +30,9 @@ Public Class QMService
             _sysArgs = _seltaRenApp.SysArgs
             _seltaRenApp.AutoLogExceptions = True
             _sysArgs.AppUserId = 1
+            ' The DorleZa business tables go in after Core's, and the module is registered for GetDataObject.
+            Dim installResult As Torvovia.Interfaces.IMethodResult = DorleZa.BusinessObjects.DorleZaApplication.InstallAndRegister(_sysArgs)
+            If installResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException(installResult.ErrorMessage)
         End If
     End Sub
 

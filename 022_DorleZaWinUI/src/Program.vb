@@ -30,6 +30,15 @@ Public Module Program
 
         If result = StartUp.StartUpResult.End Then Return 0
 
+        ' The DorleZa business tables go in after Core's, and the module is registered for GetDataObject.
+        Dim installResult As IMethodResult = DorleZa.BusinessObjects.DorleZaApplication.InstallAndRegister(startUpArgs.RadApp.SysArgs)
+        If installResult.Result <> IMethodResult.MethodResultStatus.Success Then
+            MessageBox.Show(installResult.ErrorMessage, System.Windows.Forms.Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return 1
+        End If
+        ' Saves of the business objects send their notifications to the application logic's handlers.
+        DorleZa.ApplicationLogic.NotificationHandlers.NotificationRegistry.Register(startUpArgs.RadApp)
+
         Dim winApp As New Torvovia.WinUI.Application(startUpArgs.RadApp)
         ' Report criteria work out their rolling date ranges ("Today", "Last Week") through this handler.
         Torvovia.Core.ReportDataFactory.InitHandler()

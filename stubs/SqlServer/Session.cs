@@ -122,7 +122,8 @@ namespace SqlServerStandIn
             {
                 _my = new MySqlConnection(Program.MariaDb);
                 _my.Open();
-                Exec("SET SESSION sql_mode='MSSQL,NO_BACKSLASH_ESCAPES,STRICT_TRANS_TABLES,NO_ENGINE_SUBSTITUTION', SESSION autocommit=1");
+                // NO_AUTO_VALUE_ON_ZERO: an explicit 0 into an identity column is kept, as SQL Server keeps it (lookup rows keyed 0).
+                Exec("SET SESSION sql_mode='MSSQL,NO_BACKSLASH_ESCAPES,STRICT_TRANS_TABLES,NO_ENGINE_SUBSTITUTION,NO_AUTO_VALUE_ON_ZERO', SESSION autocommit=1");
                 EnsureCatalog(catalog);
                 UseCatalog(catalog);
             }

@@ -1,0 +1,5068 @@
+/* DorleZa business tables (dbo): one table per business object of DorleZa.BusinessObjects that holds its
+   own row, with the columns of its data table; lookup rows keyed by the values of its ...Index enum. */
+CREATE TABLE [dbo].[AccountingBranch] (
+  [AccountingBranchId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [AccountingBranchCode] NVARCHAR(10) DEFAULT '',
+  [AccountingBranchDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [AccountingCodeTypeId] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[AccountingSystem] (
+  [AccountingSystemId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [AccountingSystemCode] NVARCHAR(10) DEFAULT '',
+  [AccountingSystemDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[AdjustmentReason] (
+  [AdjustmentReasonId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [AdjustmentReasonCode] NVARCHAR(10) DEFAULT '',
+  [AdjustmentReasonDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ApiKey] (
+  [ApiKeyId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ApiKeyUserId] NVARCHAR(50) DEFAULT '',
+  [ApiKeySecret] NVARCHAR(MAX) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [ApiKeyDescription] NVARCHAR(20) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[AttributeType] (
+  [AttributeTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [AttributeType] NVARCHAR(MAX) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[BankAccountFormat] (
+  [BankAccountFormatId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [BankAccountFormatCode] NVARCHAR(50) DEFAULT '',
+  [BankAccountFormatDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[BankingExportFormat] (
+  [BankingExportFormatId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [BankingExportCode] NVARCHAR(50) DEFAULT '',
+  [BankingExportDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Batch] (
+  [BatchId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [BatchCode] NVARCHAR(50) DEFAULT '',
+  [PlantingId] INT DEFAULT -1, [HarvestDate] DATETIME DEFAULT '20991231',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [PaymentRunId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[BatchCreationRule] (
+  [BatchCreationRuleId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [BatchCreationRuleCode] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[BatchMarket] (
+  [BatchMarketId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [BatchId] INT DEFAULT -1, [MarketId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[BinCardPrintJob] (
+  [BinCardPrintJobId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [HarvestEventId] INT DEFAULT -1,
+  [PrintedDate] DATETIME DEFAULT '20991231', [QuantityPrinted] INT DEFAULT 0, [StartPalletNumber] INT DEFAULT 0,
+  [EndPalletNumber] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL, [PackerId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[BinFillingMode] (
+  [BinFillingModeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [BinFillingModeCode] NVARCHAR(50) DEFAULT '',
+  [BinFillingModeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Brand] (
+  [BrandId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [BrandCode] NVARCHAR(MAX) DEFAULT '',
+  [BrandDescription] NVARCHAR(MAX) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[BrandToCustomerGroup] (
+  [BrandToCustomerGroupId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CustomerGroupId] INT DEFAULT -1,
+  [BrandId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CharacteristicParent] (
+  [CharacteristicParentId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CharacteristicParentDescription] NVARCHAR(100) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CharacteristicType] (
+  [CharacteristicTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CharacteristicTypeDescription] NVARCHAR(50) DEFAULT '', [PriorityValue] INT DEFAULT 0,
+  [IsDateFilter] BIT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [IsInwardsReceiptCharacteristic] BIT DEFAULT 0,
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [IsSohCharacteristic] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[CharacteristicTypeToCharacteristicParent] (
+  [CharacteristicTypeToCharacteristicParentId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CharacteristicParentId] INT DEFAULT 0, [CharacteristicTypeId] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ChargeBasis] (
+  [ChargeBasisId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ChargeBasisCode] NVARCHAR(10) DEFAULT '',
+  [ChargeBasisDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ChargeMethod] (
+  [ChargeMethodID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ChargeMethodCode] NVARCHAR(20) DEFAULT '',
+  [ChargeMethodDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [IsPurchaseOrderMethod] BIT DEFAULT 0, [IsPackrunMethod] BIT DEFAULT 0, [IsDespatchMethod] BIT DEFAULT 0,
+  [IsCreditChargeMethod] BIT DEFAULT 0, [IsPaymentAccountChargeMethod] BIT DEFAULT 0,
+  [IsDebitChargeMethod] BIT DEFAULT 0, [IsWeightBased] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[ChargeMethodToCharacteristicParent] (
+  [ChargeMethodToCharacteristicParentId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CharacteristicParentId] INT DEFAULT 0, [ChargeMethodId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CommsMethod] (
+  [CommsMethodId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CommsMethodCode] NVARCHAR(20) DEFAULT '',
+  [CommsMethodDescription] NVARCHAR(20) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ContainerType] (
+  [ContainerTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ContainerTypeCode] NVARCHAR(50) DEFAULT '',
+  [ContainerTypeDescription] NVARCHAR(50) DEFAULT '', [ISOCode] NVARCHAR(20) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CommodityCode] NVARCHAR(20) DEFAULT '',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ContractPackingInvoice] (
+  [ContractPackingInvoiceId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackrunID] INT DEFAULT -1,
+  [Date] DATETIME DEFAULT '20991231', [AppUserID] INT DEFAULT -1, [Exported] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [InvoiceNumber] NVARCHAR(50) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[ContractPackingInvoiceLine] (
+  [ContractPackingInvoiceLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProductID] INT DEFAULT -1,
+  [Quantity] DECIMAL(18,4) DEFAULT 0.0, [Rate] DECIMAL(18,4) DEFAULT 0.0, [DeductionTypeID] INT DEFAULT 0,
+  [Total] DECIMAL(18,4) DEFAULT 0.0, [GST] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [ContractPackingInvoiceID] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[CostAnalysisType] (
+  [CostAnalysisTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CostAnalysisTypeCode] NVARCHAR(10) DEFAULT '',
+  [CostAnalysisTypeDescription] NVARCHAR(50) DEFAULT '', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [DeletedDate] DATETIME DEFAULT '20991231'
+)
+GO
+CREATE TABLE [dbo].[CostType] (
+  [CostTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CostTypeCode] NVARCHAR(10) DEFAULT '',
+  [CostTypeDescription] NVARCHAR(50) DEFAULT '', [ChargeMethodId] INT DEFAULT -1,
+  [DefaultRate] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [IsPackingCharge] BIT DEFAULT 0, [AdjustsGrossSales] BIT DEFAULT 0, [ReduceFromTotalFrieght] BIT DEFAULT 0,
+  [AccountingDescription] NVARCHAR(50) DEFAULT '', [AccountingCode] NVARCHAR(20) DEFAULT '',
+  [AccountingTaxType] NVARCHAR(50) DEFAULT '', [IsCommissionCost] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[CountryOfOrigin] (
+  [CountryOfOriginId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CountryOfOriginCode] NVARCHAR(10) DEFAULT '',
+  [CountryOfOriginDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CreditHandlingUnitSummary] (
+  [CreditHandlingUnitSummaryId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CreditNoteId] INT DEFAULT -1,
+  [HandlingUnitId] INT DEFAULT -1, [Quantity] INT DEFAULT 0, [ChargeRate] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [GSTApplicable] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[CreditLimit] (
+  [CreditLimitId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CustomerID] INT DEFAULT -1,
+  [CurrencyId] INT DEFAULT -1, [CreditLimitAmount] DECIMAL(18,4) DEFAULT 0.0,
+  [CurrentCreditAmount] DECIMAL(18,4) DEFAULT 0.0, [WarningLevelPercentage] DECIMAL(18,4) DEFAULT 0.0,
+  [FromDate] DATETIME DEFAULT '20991231', [ToDate] DATETIME DEFAULT '20991231',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CreditNote] (
+  [CreditNoteID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CreditRef] NVARCHAR(50) DEFAULT '',
+  [CreditDate] DATETIME DEFAULT '20991231', [AppUserID] INT DEFAULT -1, [Exported] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [Total] DECIMAL(18,4) DEFAULT 0.0, [CreditTypeID] INT DEFAULT 0,
+  [PalletSpaces] INT DEFAULT 0, [EntityAddressId] INT DEFAULT -1, [FacilityId] INT DEFAULT -1,
+  [TransportCompanyId] INT DEFAULT -1, [OrderId] INT DEFAULT -1, [TransportCost] DECIMAL(18,4) DEFAULT 0.0,
+  [Emailed] BIT DEFAULT 0, [Comment] NVARCHAR(MAX) DEFAULT '', [Truck] NVARCHAR(50) DEFAULT '',
+  [Driver] NVARCHAR(50) DEFAULT '', [CreditCurrencyId] INT DEFAULT -1,
+  [CreditExchangeRate] DECIMAL(18,4) DEFAULT 0.0, [ExportedFileName] NVARCHAR(50) DEFAULT '',
+  [ExportedDateTime] DATETIME
+)
+GO
+CREATE TABLE [dbo].[CreditNoteLine] (
+  [CreditNoteLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [OrderLineId] INT DEFAULT -1,
+  [Quantity] INT DEFAULT 0, [CreditNoteId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [Rate] DECIMAL(18,4) DEFAULT 0.0, [GSTApplicable] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[CreditNoteOperationalCost] (
+  [CreditNoteOperationalCostId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CreditNoteId] INT DEFAULT -1,
+  [SundryCostTypeId] INT DEFAULT -1, [Quantity] DECIMAL(18,4) DEFAULT 0.0, [Rate] DECIMAL(18,4) DEFAULT 0.0,
+  [GstApplicable] BIT DEFAULT 0, [VendorId] INT DEFAULT -1, [Comment] NVARCHAR(50) DEFAULT '',
+  [InvoiceNumber] NVARCHAR(50) DEFAULT '', [InvoiceDate] DATETIME DEFAULT '20991231', [Paid] BIT DEFAULT 0,
+  [Reference] NVARCHAR(50) DEFAULT '', [VendorRate] DECIMAL(18,4) DEFAULT 0.0, [Exported] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [CreditToCustomer] BIT DEFAULT 0, [InternalCredit] BIT DEFAULT 0,
+  [GLCode] NVARCHAR(50) DEFAULT '', [ChargeToCustomer] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[CreditPack] (
+  [CreditPackId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackId] INT DEFAULT 0, [PalletId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [CreditNoteLineId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[CreditPallet] (
+  [CreditPalletId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CreditNoteId] INT DEFAULT -1,
+  [PalletId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [IsPartialReturn] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[CreditPalletSummary] (
+  [CreditPalletSummaryId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CreditNoteId] INT DEFAULT -1,
+  [PalletTypeId] INT DEFAULT -1, [Quantity] INT DEFAULT 0, [ChargeRate] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [GSTApplicable] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[CreditType] (
+  [CreditTypeID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CreditTypeDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Currency] (
+  [CurrencyId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CurrencyCode] NVARCHAR(10) DEFAULT '',
+  [CurrencyDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CurrencyRate] (
+  [CurrencyRateId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CurrencyId] INT DEFAULT -1,
+  [StartDate] DATETIME DEFAULT GETDATE(), [EndDate] DATETIME DEFAULT '20991231',
+  [Rate] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Customer] (
+  [CustomerID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [EntityID] INT DEFAULT -1,
+  [CustomerGroupID] INT DEFAULT -1, [CustomerCode] NVARCHAR(20) DEFAULT '',
+  [CustomerDescription] NVARCHAR(50) DEFAULT '', [LogisticsCustomer] INT DEFAULT 0,
+  [DefaultCustomerCharge] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [OrderTypeID] INT DEFAULT -1, [PackagingChargesApplicable] BIT DEFAULT 0, [HideGST] BIT DEFAULT 0,
+  [FreightPayeeCode] NVARCHAR(10) DEFAULT '', [LoadPriority] INT DEFAULT 0, [PaymentTermsId] INT DEFAULT -1,
+  [BranchCode] NVARCHAR(10) DEFAULT '', [GLCode] NVARCHAR(50) DEFAULT '',
+  [GenerateSingleSalesInvoice] BIT DEFAULT 0, [GenerateSingleDeliveryDocket] BIT DEFAULT 0,
+  [OrderImportFormatId] INT DEFAULT -1, [ExportCustomer] BIT DEFAULT 0, [LevyExempt] BIT DEFAULT 0,
+  [OrderComment] NVARCHAR(MAX), [DebtorId] INT DEFAULT -1, [FreightForwarderId] INT DEFAULT -1,
+  [CustomerPaymentMethodId] INT DEFAULT -1, [MarketCreditNumber] NVARCHAR(50) DEFAULT '',
+  [ExternalCustomerCode] NVARCHAR(50) DEFAULT '', [RegionId] INT DEFAULT -1,
+  [AccountingBranchId] INT DEFAULT -1, [DefaultTransportCompanyId] INT DEFAULT -1,
+  [DefaultChargeableFreight] BIT DEFAULT 0, [SpecifyDespatchValidation] BIT DEFAULT 0,
+  [StrictDespatchValidation] BIT DEFAULT 0, [StrictAllocationValidation] BIT DEFAULT 0,
+  [DefaultSourceFacilityId] INT DEFAULT -1, [MarketOrdersOnly] BIT DEFAULT 0, [DefaultTraderId] INT DEFAULT -1,
+  [DefaultOrderNotificationText] NVARCHAR(MAX) DEFAULT '', [PrintPalletTags] BIT DEFAULT 0,
+  [ChargeOperationalCosts] BIT DEFAULT 0, [DefaultOperationalCostTemplateId] INT DEFAULT 0,
+  [ChargeFairTrade] BIT DEFAULT 0, [FreightChargeId] INT DEFAULT -1, [DeliveryAddressId] INT DEFAULT -1,
+  [OrderProductsByDefault] BIT DEFAULT 0, [ShipToForMasterPO] BIT DEFAULT 0, [BillToForMasterPO] BIT DEFAULT 0,
+  [PhoneNumber] NVARCHAR(100) DEFAULT '', [Email] NVARCHAR(MAX) DEFAULT '',
+  [ContactPerson] NVARCHAR(50) DEFAULT '', [BillOfLadingText] NVARCHAR(MAX) DEFAULT '',
+  [CarrierConfirmationText] NVARCHAR(MAX) DEFAULT '', [PickTicketText] NVARCHAR(MAX) DEFAULT '',
+  [DeliveryNoteText] NVARCHAR(MAX) DEFAULT '', [UseEmailForInvoicing] BIT DEFAULT 0, [Blocked] BIT DEFAULT 0,
+  [EnableMobileOrders] BIT DEFAULT 0, [ExternalPackagingAccount] NVARCHAR(40) DEFAULT '',
+  [UseArrivalDatefor2icEffectiveDate] BIT DEFAULT 0, [EmptyContainerAccountId] INT DEFAULT -1,
+  [TrackEmptyContainers] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[CustomerFile] (
+  [CustomerFileId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [Description] NVARCHAR(50) DEFAULT '',
+  [Path] NVARCHAR(200) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [FileObjectTypeId] INT DEFAULT 0, [ObjectId] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[CustomerGroup] (
+  [CustomerGroupID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CustomerGroupCode] NVARCHAR(10) DEFAULT '',
+  [CustomerGroupDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [VendorNumber] NVARCHAR(20) DEFAULT '', [RequiresSSCCPalletCard] BIT DEFAULT 0, [Colour] INT DEFAULT 0,
+  [SalesModifierId] INT DEFAULT -1, [SalesModifierRate] DECIMAL(18,4) DEFAULT 0.0,
+  [GSTApplicableForSalesInvoices] BIT DEFAULT 0, [EdiExportFormatId] INT DEFAULT -1,
+  [LabelAddressText] NVARCHAR(MAX) DEFAULT '', [EDINumber] NVARCHAR(20) DEFAULT '',
+  [CustomFileFormatId] INT DEFAULT -1, [EdiDeliveryMethodId] INT DEFAULT -1,
+  [VendorName] NVARCHAR(50) DEFAULT '', [SendInvoice] BIT DEFAULT 0, [SendASN] BIT DEFAULT 0,
+  [SendPOA] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[CustomerGroupDateConfiguration] (
+  [CustomerGroupDateConfigurationId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CustomerGroupId] INT DEFAULT -1,
+  [ProduceId] INT DEFAULT -1, [DateTypeId] INT DEFAULT 0, [NumberOfDays] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CustomerGroupPalletCardFormat] (
+  [CustomerGroupPalletCardFormatId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CustomerGroupId] INT DEFAULT -1,
+  [PalletCardFormatId] INT DEFAULT -1, [PalletCardTypeId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [QuantityToPrint] INT DEFAULT 0,
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CustomerGroupProductDefinition] (
+  [CustomerGroupProductDefinitionId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProductId] INT DEFAULT -1,
+  [CustomerGroupId] INT DEFAULT -1, [CustomerProductNumber] NVARCHAR(50) DEFAULT '',
+  [CustomerBarcode] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [CustomerProductDescription] NVARCHAR(60) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[CustomerMobileProduct] (
+  [CustomerMobileProductId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CustomerID] INT DEFAULT -1,
+  [ProductId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL, [SortOrder] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[CustomerMobileProductAttribute] (
+  [CustomerMobileProductAttributeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CustomerID] INT DEFAULT -1,
+  [ProduceIds] NVARCHAR(100) DEFAULT '', [VarietyIds] NVARCHAR(100) DEFAULT '',
+  [ProductColourIds] NVARCHAR(100) DEFAULT '', [GradeIds] NVARCHAR(100) DEFAULT '',
+  [ProductSizeIds] NVARCHAR(100) DEFAULT '', [HandlingUnitIds] NVARCHAR(100) DEFAULT '',
+  [PackTypeIds] NVARCHAR(100) DEFAULT '', [BrandIDs] NVARCHAR(100) DEFAULT '',
+  [ItemBrandIds] NVARCHAR(100) DEFAULT '', [FruitLabelIds] NVARCHAR(100) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CustomerPackagingMaterialSummary] (
+  [CustomerPackagingMaterialSummaryId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CustomerID] INT DEFAULT -1,
+  [PackagingMaterialId] INT DEFAULT -1, [Quantity] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CustomerPaymentMethod] (
+  [CustomerPaymentMethodId] INT NOT NULL PRIMARY KEY,
+  [CustomerPaymentMethodDescription] NVARCHAR(MAX) DEFAULT '', [RequiresMarketCreditNumber] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CustomerPlan] (
+  [CustomerPlanId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CustomerPlanCode] NVARCHAR(50) DEFAULT '',
+  [CustomerPlanDescription] NVARCHAR(50) DEFAULT '', [CustomerPlanTypeId] INT DEFAULT 0,
+  [StartDate] DATETIME DEFAULT GETDATE(), [EndDate] DATETIME DEFAULT '20991231', [Active] BIT DEFAULT 1,
+  [Version] INT DEFAULT 0, [SeasonId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CustomerPlanLine] (
+  [CustomerPlanLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CustomerPlanId] INT DEFAULT 0,
+  [ProduceId] INT DEFAULT -1, [VarietyId] INT DEFAULT -1, [BrandId] INT DEFAULT -1,
+  [GrowingMethodId] INT DEFAULT -1, [CustomerId] INT DEFAULT -1, [RegionId] INT DEFAULT -1,
+  [ProgrammeId] INT DEFAULT -1, [CustomerGroupId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [PortId] INT DEFAULT -1, [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CustomerPlanLineISO] (
+  [CustomerPlanLineISOId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CustomerPlanLineId] INT DEFAULT 0,
+  [IsoWeek] INT DEFAULT 0, [Total] INT DEFAULT 0, [Year] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CustomerPlanType] (
+  [CustomerPlanTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CustomerPlanTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CustomerPricingImportFormat] (
+  [CustomerPricingImportFormatId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CustomerPricingImportFormatCode] NVARCHAR(50) DEFAULT '',
+  [CustomerPricingImportFormatDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CustomerPricingPeriod] (
+  [CustomerPricingPeriodId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [StartDate] DATETIME DEFAULT GETDATE(),
+  [EndDate] DATETIME DEFAULT '20991231', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [PricingPeriodTypeId] INT DEFAULT 0, [Comment] NVARCHAR(MAX) DEFAULT '', [PricingPriority] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[CustomerProductPricing] (
+  [CustomerProductPricingId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CustomerId] INT DEFAULT -1,
+  [ProductId] INT DEFAULT -1, [CurrencyId] INT DEFAULT -1, [Price] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [CustomerPricingPeriodId] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[CustomerToSubCustomer] (
+  [CustomerToSubCustomerId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SubCustomerCode] NVARCHAR(20) DEFAULT '',
+  [SubCustomerDescription] NVARCHAR(50) DEFAULT '', [CustomerId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CustomFileFormat] (
+  [CustomFileFormatId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CustomFileFormatCode] NVARCHAR(10) DEFAULT '',
+  [CustomFileFormatDescription] NVARCHAR(50) DEFAULT '', [CustomFileFormatFileTypeId] INT DEFAULT 0,
+  [SpecifyColumnHeaderInOutputFile] BIT DEFAULT 0, [CustomFileFormatExportSourceId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [ExcelSheetName] NVARCHAR(50) DEFAULT '',
+  [CustomFileFormatTypeId] INT DEFAULT 0, [RowOffset] INT DEFAULT 0,
+  [CustomFileFormatImportMethodId] INT DEFAULT -1, [CustomFileFormatInvoiceTypeId] INT DEFAULT -1,
+  [IgnoreLastRows] INT DEFAULT 0, [SortOrder] INT DEFAULT 0, [PrimaryFileId] INT DEFAULT -1,
+  [CustomFileFormatSecondaryExportSourceId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[CustomFileFormatExportSource] (
+  [CustomFileFormatExportSourceId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CustomFileFormatExportSourceCode] NVARCHAR(20) DEFAULT '',
+  [CustomFileFormatExportSourceDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CustomFileFormatFileType] (
+  [CustomFileFormatFileTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CustomFileFormatFileTypeCode] NVARCHAR(10) DEFAULT '',
+  [CustomFileFormatFileTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CustomFileFormatImportMethod] (
+  [CustomFileFormatImportMethodId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CustomFileFormatImportMethodDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CustomFileFormatInvoiceType] (
+  [CustomFileFormatInvoiceTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CustomFileFormatInvoiceTypeCode] NVARCHAR(50) DEFAULT '',
+  [CustomFileFormatInvoiceTypeDescription] NVARCHAR(100) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CustomFileFormatMapping] (
+  [CustomFileFormatMappingId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CustomFileFormatId] INT DEFAULT -1,
+  [CustomFileFormatMappingExportFieldId] INT DEFAULT -1, [ColumnPosition] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [ColumnName] NVARCHAR(50) DEFAULT '',
+  [ImportFieldName] NVARCHAR(50) DEFAULT '', [CustomFileFormatMappingGroupTypeId] INT DEFAULT -1,
+  [CustomFileFormatMappingSortTypeId] INT DEFAULT -1, [SortIndex] INT DEFAULT 0,
+  [FormatString] NVARCHAR(50) DEFAULT '', [CustomFileFormatMappingFormatTypeId] INT DEFAULT -1,
+  [FreeTextValue] NVARCHAR(50) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[CustomFileFormatMappingExportField] (
+  [CustomFileFormatMappingExportFieldId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CustomFileFormatMappingExportFieldDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [SortOrder] INT DEFAULT 0,
+  [CustomFileFormatExportSourceId] INT DEFAULT -1, [CustomFileFormatSecondaryExportSourceId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[CustomFileFormatMappingFormatType] (
+  [CustomFileFormatMappingFormatTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CustomFileFormatMappingFormatTypeDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CustomFileFormatMappingGroupType] (
+  [CustomFileFormatMappingGroupTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CustomFileFormatMappingGroupTypeDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CustomFileFormatMappingSortType] (
+  [CustomFileFormatMappingSortTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CustomFileFormatMappingSortTypeDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CustomFileFormatSecondaryExportSource] (
+  [CustomFileFormatSecondaryExportSourceId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ViewDescription] NVARCHAR(100) DEFAULT '', [CustomFileFormatExportSourceId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CustomFileFormatType] (
+  [CustomFileFormatTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CustomFileFormatTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CustomPalletCardReportFormat] (
+  [CustomPalletCardReportFormatId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CustomPalletCardReportFormatCode] NVARCHAR(20) DEFAULT '',
+  [CustomPalletCardReportFormatDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[DataMapping] (
+  [DataMappingId] INT NOT NULL PRIMARY KEY, [DataMappingRecordTypeId] INT DEFAULT -1,
+  [PostingGroup] NVARCHAR(MAX) DEFAULT '', [EntityTypeId] INT DEFAULT -1, [EntityAddressTypeId] INT DEFAULT -1,
+  [InvoiceAddressTypeId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[DataMappingRecordType] (
+  [DataMappingRecordTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [DataMappingRecordTypeCode] NVARCHAR(50) DEFAULT '',
+  [DataMappingRecordTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[DateType] (
+  [DateTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [DateTypeDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[DebitNote] (
+  [DebitNoteID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [DebitRef] NVARCHAR(50) DEFAULT '',
+  [DebitDate] DATETIME DEFAULT '20991231', [AppUserID] INT DEFAULT -1, [Exported] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [Total] DECIMAL(18,4) DEFAULT 0.0, [DebitTypeID] INT DEFAULT -1,
+  [Comment] NVARCHAR(MAX) DEFAULT '', [OrderId] INT DEFAULT -1, [Emailed] BIT DEFAULT 0,
+  [ExportedFileName] NVARCHAR(50) DEFAULT '', [ExportedDateTime] DATETIME DEFAULT '20991231'
+)
+GO
+CREATE TABLE [dbo].[DebitNoteLine] (
+  [DebitNoteLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [OrderLineId] INT DEFAULT -1,
+  [Quantity] INT DEFAULT 0, [DebitNoteId] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [Rate] DECIMAL(18,4) DEFAULT 0.0, [GSTApplicable] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[DebitNoteOperationalCost] (
+  [DebitNoteOperationalCostId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [DebitNoteId] INT DEFAULT 0,
+  [SundryCostTypeId] INT DEFAULT -1, [Quantity] DECIMAL(18,4) DEFAULT 0.0, [Rate] DECIMAL(18,4) DEFAULT 0.0,
+  [GstApplicable] BIT DEFAULT 0, [VendorId] INT DEFAULT -1, [Comment] NVARCHAR(50) DEFAULT '',
+  [InvoiceNumber] NVARCHAR(50) DEFAULT '', [InvoiceDate] DATETIME DEFAULT '20991231', [Paid] BIT DEFAULT 0,
+  [Reference] NVARCHAR(50) DEFAULT '', [VendorRate] DECIMAL(18,4) DEFAULT 0.0, [Exported] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [CreditToCustomer] BIT DEFAULT 0, [InternalDebit] BIT DEFAULT 0,
+  [GLCode] NVARCHAR(50) DEFAULT '', [ChargeToCustomer] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[DebitPack] (
+  [DebitPackId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackId] INT DEFAULT 0, [PalletId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [DebitNoteLineId] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[DebitPallet] (
+  [DebitPalletId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [DebitNoteId] INT DEFAULT 0,
+  [PalletId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [IsPartialReturn] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[DebitType] (
+  [DebitTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [Description] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Debtor] (
+  [DebtorId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [DebtorCode] NVARCHAR(10) DEFAULT '',
+  [DebtorDescription] NVARCHAR(50) DEFAULT '', [DebtorAddress] NVARCHAR(MAX) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [EntityId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[DeductionType] (
+  [DeductionTypeID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [DeductionTypeCode] NVARCHAR(10) DEFAULT '',
+  [DeductionTypeDescription] NVARCHAR(50) DEFAULT '', [DefaultRate] DECIMAL(18,4) DEFAULT 0.0,
+  [ChargeMethodID] INT DEFAULT 0, [GLCode] NVARCHAR(10) DEFAULT '', [GSTExempt] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [ReduceFromTotalFrieght] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[DefaultTransportCost] (
+  [DefaultTransportCostId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [TransportCompanyId] INT DEFAULT -1,
+  [SourceFacilityId] INT DEFAULT -1, [DestinationFacilityId] INT DEFAULT -1, [CustomerId] INT DEFAULT -1,
+  [DefaultCost] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[DeletedPack] (
+  [DeletedPackId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackId] INT DEFAULT 0, [PalletId] INT DEFAULT -1,
+  [AppUserId] INT DEFAULT -1, [ComputerName] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[DeliveryDaysToRegion] (
+  [DeliveryDaysToRegionId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SourceFacilityId] INT DEFAULT -1,
+  [RegionId] INT DEFAULT -1, [DeliveryDays] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Despatch] (
+  [DespatchID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [DespatchRef] NVARCHAR(50) DEFAULT '',
+  [DespatchDate] DATETIME DEFAULT '20991231', [OrderID] INT DEFAULT -1, [DespatchStatusID] INT DEFAULT -1,
+  [ConsignmentID] INT DEFAULT 0, [ConsignmentNo] NVARCHAR(50) DEFAULT '',
+  [ConsignmentRequiresUpdate] BIT DEFAULT 0, [Truck] NVARCHAR(50) DEFAULT '', [Driver] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [EntityAddressID] INT DEFAULT -1,
+  [DeliveryNote] NVARCHAR(MAX) DEFAULT '', [SupplierID] INT DEFAULT -1, [Exported] BIT DEFAULT 0,
+  [LocalTransportCompanyID] INT DEFAULT -1, [OutofTownTransportCompanyID] INT DEFAULT -1,
+  [ChargeableFreight] BIT DEFAULT 0, [InvoiceEmailed] BIT DEFAULT 0, [PalletSpaces] DECIMAL(18,4) DEFAULT 0.0,
+  [EstimatedArrivalDate] DATETIME DEFAULT '20991231', [ChepDocketNumber] NVARCHAR(20) DEFAULT '',
+  [TransportCost] DECIMAL(18,4) DEFAULT 0.0, [SourceFacilityId] INT DEFAULT -1, [SentToAccounts] BIT DEFAULT 0,
+  [LoadingComplete] BIT DEFAULT 0, [AccountPaid] BIT DEFAULT 0, [GSTApplicable] BIT DEFAULT 0,
+  [CustomerPackingNumber] NVARCHAR(20) DEFAULT '', [InProgress] BIT DEFAULT 0, [PrimaryDespatch] BIT DEFAULT 0,
+  [LoadInspectionDate] DATETIME DEFAULT '20991231', [ContainerTypeId] INT DEFAULT -1,
+  [ContainerNumber] NVARCHAR(50) DEFAULT '', [SealNumber] NVARCHAR(50) DEFAULT '',
+  [TempRecorder1] NVARCHAR(50) DEFAULT '', [TempRecorder2] NVARCHAR(50) DEFAULT '',
+  [EstDepartureDate] DATETIME DEFAULT '20991231', [GrossWeight] DECIMAL(18,4) DEFAULT 0.0,
+  [ContainerTareWeight] DECIMAL(18,4) DEFAULT 0.0, [VentSetting] INT DEFAULT 0,
+  [HumiditySetting] DECIMAL(18,4) DEFAULT 0.0, [TemperatureSetting] DECIMAL(18,4) DEFAULT 0.0,
+  [FreightForwarderId] INT DEFAULT -1, [MarketStoreExported] BIT DEFAULT 0, [EdiVersionNumber] INT DEFAULT 0,
+  [TruckLoadId] INT DEFAULT -1, [Docket2] NVARCHAR(20) DEFAULT '', [Docket3] NVARCHAR(20) DEFAULT '',
+  [EdiSent] BIT DEFAULT 0, [BillofLadingComments] NVARCHAR(MAX) DEFAULT '',
+  [CarrierConfirmationComments] NVARCHAR(MAX) DEFAULT '', [PickTicketComments] NVARCHAR(MAX) DEFAULT '',
+  [TransportTemp] NVARCHAR(20) DEFAULT '', [Revised] BIT DEFAULT 0, [USDASealNumber] NVARCHAR(50) DEFAULT '',
+  [USDACertNumber] NVARCHAR(50) DEFAULT '', [SolicitationItem] NVARCHAR(50) DEFAULT '',
+  [SolicitationNumber] NVARCHAR(50) DEFAULT '', [SolicitationDescription] NVARCHAR(50) DEFAULT '',
+  [MinTemp] DECIMAL(18,4) DEFAULT 0.0, [MaxTemp] DECIMAL(18,4) DEFAULT 0.0,
+  [LoadingTime] DATETIME DEFAULT '20991231', [FreightChargeId] INT DEFAULT -1, [AccountPartPaid] BIT DEFAULT 0,
+  [AmountPaid] DECIMAL(18,4) DEFAULT 0.0, [FreightCustomerNumber] NVARCHAR(20) DEFAULT '',
+  [ASNSent] BIT DEFAULT 0, [PackagingExported] BIT DEFAULT 0, [DestinationPortId] INT DEFAULT -1,
+  [BookingRefNo] NVARCHAR(50) DEFAULT '', [DestinationPlantingId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[DespatchAllocatePack] (
+  [DespatchAllocatePackId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [DespatchID] INT DEFAULT -1,
+  [PackID] INT DEFAULT 0, [PalletId] INT DEFAULT -1, [ProductId] INT DEFAULT -1,
+  [DespatchedOrderLineId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[DespatchAllocatePallet] (
+  [DespatchAllocatePalletId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [DespatchID] INT DEFAULT -1,
+  [PalletId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[DespatchAllocatePartPallet] (
+  [DespatchAllocatePartPalletId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [DespatchID] INT DEFAULT -1,
+  [PalletId] INT DEFAULT -1, [ProductId] INT DEFAULT -1, [SupplierId] INT DEFAULT -1,
+  [PackDate] DATETIME DEFAULT '20991231', [HarvestDate] DATETIME DEFAULT '20991231',
+  [Quantity] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [Weight] DECIMAL(18,4) DEFAULT 0.0, [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[DespatchCost] (
+  [DespatchCostId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [Cost] DECIMAL(18,4) DEFAULT 0.0,
+  [DespatchId] INT DEFAULT -1, [PackTypeId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[DespatchDocument] (
+  [DespatchDocumentId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [DespatchDocumentCode] NVARCHAR(30) DEFAULT '',
+  [DespatchDocumentDescription] NVARCHAR(50) DEFAULT '', [ShowDespatchDocForEntity] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[DespatchHandlingUnitSummary] (
+  [DespatchHandlingUnitSummaryID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [DespatchID] INT DEFAULT -1,
+  [HandlingUnitID] INT DEFAULT -1, [Quantity] INT DEFAULT 0, [ChargeRate] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [Credit] BIT DEFAULT 0, [CreditNoteID] INT DEFAULT -1,
+  [GSTApplicable] BIT DEFAULT 0, [QuantityReturned] INT DEFAULT 0, [QuantityCharged] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[DespatchPack] (
+  [DespatchPackId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [DespatchId] INT DEFAULT 0, [PackId] INT DEFAULT 0,
+  [PalletId] INT DEFAULT -1, [DispatchedOrderLineId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [ProductId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[DespatchPackagingMaterialSummary] (
+  [DespatchPackagingMaterialSummaryId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PackagingMaterialId] INT DEFAULT -1, [DespatchId] INT DEFAULT -1, [Quantity] DECIMAL(18,4) DEFAULT 0.0,
+  [ChargeRate] DECIMAL(18,4) DEFAULT 0.0, [GstApplicable] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[DespatchPallet] (
+  [DespatchPalletId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [DespatchId] INT DEFAULT 0,
+  [PalletId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[DespatchPalletsAtFront] (
+  [DespatchPalletsAtFrontId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [DespatchId] INT DEFAULT -1,
+  [PalletId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[DespatchPalletSummary] (
+  [DespatchPalletSummaryID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [DespatchID] INT DEFAULT -1,
+  [PalletTypeID] INT DEFAULT -1, [Quantity] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [ChargeRate] DECIMAL(18,4) DEFAULT 0.0, [Credit] BIT DEFAULT 0, [CreditNoteID] INT DEFAULT -1,
+  [GSTApplicable] BIT DEFAULT 0, [QuantityReturned] INT DEFAULT 0, [QuantityCharged] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[DespatchProductSummary] (
+  [DespatchProductSummaryId] BIGINT IDENTITY(1,1) NOT NULL PRIMARY KEY, [DespatchID] INT DEFAULT -1,
+  [InwardsReceiptId] INT DEFAULT -1, [InwardsReceiptProductId] INT DEFAULT -1, [ProductId] INT DEFAULT -1,
+  [Quantity] DECIMAL(18,4) DEFAULT 0.0, [Weight] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [InwardsReceiptRatio] DECIMAL(18,4) DEFAULT 0.0,
+  [SaleUnitPrice] DECIMAL(18,4) DEFAULT 0.0, [InwardsProductQuantity] DECIMAL(18,4) DEFAULT 0.0,
+  [InwardsBatchId] INT DEFAULT -1, [PaymentAccountId] INT DEFAULT -1,
+  [PackedOnDate] DATETIME DEFAULT '20991231', [HarvestDate] DATETIME DEFAULT '20991231',
+  [RequiresCostRecalculation] BIT DEFAULT 1, [PickTypeId] INT DEFAULT -1,
+  [CalculationQuantity] DECIMAL(18,4) DEFAULT 0.0, [DespatchProductSummaryTypeId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[DespatchProductSummaryChargeLine] (
+  [DespatchProductSummaryChargeLineId] BIGINT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [DespatchProductSummaryId] BIGINT DEFAULT 0, [DespatchProductSummaryChargeTypeId] INT DEFAULT 0,
+  [SundryCostTypeId] INT DEFAULT -1, [TotalCost] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [OriginalCost] DECIMAL(18,4) DEFAULT 0.0,
+  [CostLineParentId] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[DespatchProductSummaryChargeType] (
+  [DespatchProductSummaryChargeTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [DespatchProductSummaryChargeTypeCode] NVARCHAR(10) DEFAULT '',
+  [DespatchProductSummaryChargeTypeDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[DespatchProductSummaryPackrun] (
+  [DespatchProductSummaryPackrunId] BIGINT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [DespatchProductSummaryId] BIGINT DEFAULT 0, [PackrunId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[DespatchProductSummaryType] (
+  [DespatchProductSummaryTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [DespatchProductSummaryTypeCode] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[DespatchStatus] (
+  [DespatchStatusID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [DespatchStatusDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[DespatchSundryCost] (
+  [DespatchSundryCostId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [DespatchID] INT DEFAULT -1,
+  [SundryCostTypeId] INT DEFAULT -1, [Amount] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [Quantity] DECIMAL(18,4) DEFAULT 0.0, [GstApplicable] BIT DEFAULT 0,
+  [VendorId] INT DEFAULT -1, [Comment] NVARCHAR(50) DEFAULT '', [InvoiceNum] NVARCHAR(50) DEFAULT '',
+  [InvoiceDate] DATETIME DEFAULT '20991231', [Paid] BIT DEFAULT 0, [Reference] NVARCHAR(50) DEFAULT '',
+  [ChargeToCustomer] BIT DEFAULT 0, [VendorRate] DECIMAL(18,4) DEFAULT 0.0, [Exported] BIT DEFAULT 0,
+  [CreditToCustomer] BIT DEFAULT 0, [GLCode] NVARCHAR(50) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[DistinguishingMark] (
+  [DistinguishingMarkId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [DistinguishingMarkCode] NVARCHAR(50) DEFAULT '', [DistinguishingMarkDescription] NVARCHAR(MAX) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[DOCType] (
+  [DOCTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [DOCTypeCode] NVARCHAR(50) DEFAULT '',
+  [DOCTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[DowntimeReason] (
+  [DowntimeReasonId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [DowntimeReasonCode] NVARCHAR(20) DEFAULT '',
+  [DowntimeReasonDescription] NVARCHAR(100) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [LabourRoleOffsetId] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[DowntimeReasonToLabourRole] (
+  [DowntimeReasonToLabourRoleId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [DowntimeReasonId] INT DEFAULT 0,
+  [LabourRoleId] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Driver] (
+  [DriverId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [DriverCode] NVARCHAR(100) DEFAULT '',
+  [DriverName] NVARCHAR(100) DEFAULT '', [TransportCompanyId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[DuplicatePack] (
+  [DuplicatePackId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [OriginalPackNumber] NVARCHAR(10) DEFAULT '',
+  [OriginalPackHarvestDate] DATETIME DEFAULT '20991231', [DuplicatePackNumber] NVARCHAR(10) DEFAULT '',
+  [DuplicatePackHarvestDate] DATETIME DEFAULT '20991231', [OriginalPickerId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[EdiDeliveryMethod] (
+  [EdiDeliveryMethodId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [EdiDeliveryMethodCode] NVARCHAR(20) DEFAULT '',
+  [EdiDeliveryMethodDescription] NVARCHAR(50) DEFAULT '', [EdiUrl] NVARCHAR(50) DEFAULT '',
+  [EdiUserName] NVARCHAR(20) DEFAULT '', [EdiPassword] NVARCHAR(20) DEFAULT '',
+  [ExportFolder] NVARCHAR(50) DEFAULT '', [EmailAddress] NVARCHAR(50) DEFAULT '',
+  [DefaultSubject] NVARCHAR(50) DEFAULT '', [DefaultBody] NVARCHAR(MAX) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [EdiDeliveryMethodTypeId] INT DEFAULT 0, [UseTLS] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[EdiDeliveryMethodType] (
+  [EdiDeliveryMethodTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [EdiDeliveryMethodTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[EdiExportFormat] (
+  [EdiExportFormatId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [EdiExportFormatCode] NVARCHAR(20) DEFAULT '',
+  [EdiExportFormatDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [ExportFolder] NVARCHAR(MAX) DEFAULT '', [ExportUrl] NVARCHAR(MAX) DEFAULT '',
+  [ExportUsername] NVARCHAR(50) DEFAULT '', [ExportPassword] NVARCHAR(50) DEFAULT '', [UseSsl] BIT DEFAULT 0,
+  [EdiTestMode] BIT DEFAULT 0, [ExportEmailAddresses] NVARCHAR(MAX) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[EdiReportingUnit] (
+  [EdiReportingUnitId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [EdiReportingDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[EmptyContainerAccount] (
+  [EmptyContainerAccountId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [EmptyContainerAccountCode] NVARCHAR(15) DEFAULT '',
+  [EmptyContainerAccountDescription] NVARCHAR(100) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[EmptyContainerBalance] (
+  [EmptyContainerBalanceId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [EmptyContainerTypeId] INT DEFAULT -1,
+  [Quantity] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [EmptyContainerAccountId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[EmptyContainerTransaction] (
+  [EmptyContainerTransactionId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SupplierId] INT DEFAULT -1,
+  [EmptyContainerTypeId] INT DEFAULT -1, [EmptyContainerTransactionTypeId] INT DEFAULT -1,
+  [Quantity] INT DEFAULT 0, [InwardsReceiptId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [TransactionDate] DATETIME DEFAULT '20991231', [Emailed] BIT DEFAULT 0, [FacilityId] INT DEFAULT -1,
+  [TransactionProcessed] BIT DEFAULT 0, [EmptyContainerAccountId] INT DEFAULT 0, [CustomerId] INT DEFAULT -1,
+  [Reference] NVARCHAR(50) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[EmptyContainerTransactionType] (
+  [EmptyContainerTransactionTypeId] INT NOT NULL PRIMARY KEY,
+  [EmptyContainerTransactionTypeDescription] NVARCHAR(MAX) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[EmptyContainerType] (
+  [EmptyContainerTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [EmptyContainerCode] NVARCHAR(50) DEFAULT '',
+  [EmptyContainerDescription] NVARCHAR(50) DEFAULT '', [ValuePerUnit] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Entity] (
+  [EntityId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [EntityCode] NVARCHAR(20) DEFAULT '',
+  [EntityName] NVARCHAR(100) DEFAULT '', [EntityTypeId] INT DEFAULT -1, [Title] NVARCHAR(10) DEFAULT '',
+  [FirstNames] NVARCHAR(100) DEFAULT '', [Surname] NVARCHAR(50) DEFAULT '',
+  [DateOfBirth] DATETIME DEFAULT '20991231', [GstRegistrationNo] NVARCHAR(50) DEFAULT '',
+  [IrdNo] NVARCHAR(15) DEFAULT '', [Salutation] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [ExchequerCode] NVARCHAR(50) DEFAULT '',
+  [Email] NVARCHAR(MAX) DEFAULT '', [BctiEmail] NVARCHAR(MAX) DEFAULT '', [GSTApplicable] BIT DEFAULT 0,
+  [ProductionCompanyName] NVARCHAR(100) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[EntityAddress] (
+  [EntityAddressId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [EntityId] INT DEFAULT -1,
+  [EntityAddressTypeId] INT DEFAULT 0, [CareOf] NVARCHAR(100) DEFAULT '',
+  [StreetNumber] NVARCHAR(100) DEFAULT '', [StreetRoad] NVARCHAR(100) DEFAULT '',
+  [Suburb] NVARCHAR(100) DEFAULT '', [CityTown] NVARCHAR(100) DEFAULT '', [Country] NVARCHAR(100) DEFAULT '',
+  [PostalCode] NVARCHAR(20) DEFAULT '', [Comment] NVARCHAR(MAX) DEFAULT '', [POBOX] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [FreightAddressCode] NVARCHAR(10) DEFAULT '',
+  [GardeLinCode] NVARCHAR(20) DEFAULT '', [GardeLinAddress] NVARCHAR(MAX) DEFAULT '',
+  [ShowCareOfOnConsignmentNote] BIT DEFAULT 0, [Region] NVARCHAR(100) DEFAULT '',
+  [CountryCode] NVARCHAR(10) DEFAULT '', [IsInvoiceAddress] BIT DEFAULT 0, [DestinationRegionId] INT DEFAULT -1,
+  [SourceFacilityId] INT DEFAULT -1, [TransportCompanyId] INT DEFAULT -1, [CustomerId] INT DEFAULT -1,
+  [ExternalCode] NVARCHAR(20) DEFAULT '', [UseTwoICExchangeTransactions] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[EntityAddressExchangeMaterial] (
+  [EntityAddressExchangeMaterialId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [EntityAddressId] INT DEFAULT -1,
+  [PackagingMaterialId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[EntityAddressType] (
+  [EntityAddressTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [EntityAddressTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[EntityBankAccount] (
+  [EntityBankAccountId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [EntityId] INT DEFAULT -1,
+  [Bank] NVARCHAR(2) DEFAULT '', [Branch] NVARCHAR(4) DEFAULT '', [AccountNo] NVARCHAR(7) DEFAULT '',
+  [Suffix] NVARCHAR(3) DEFAULT '', [AccountName] NVARCHAR(50) DEFAULT '', [Code] NVARCHAR(12) DEFAULT '',
+  [Reference] NVARCHAR(12) DEFAULT '', [Particulars] NVARCHAR(12) DEFAULT '',
+  [Comments] NVARCHAR(100) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [GardeLinCode] NVARCHAR(15) DEFAULT '', [AusAccountNumber] NVARCHAR(15) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[EntityCommunication] (
+  [EntityCommunicationId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [EntityId] INT DEFAULT -1,
+  [EntityCommunicationTypeId] INT DEFAULT 0, [Detail] NVARCHAR(100) DEFAULT '',
+  [Comment] NVARCHAR(MAX) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[EntityCommunicationType] (
+  [EntityCommunicationTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [EntityCommunicationTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[EntityDocumentEmailAddress] (
+  [EntityDocumentEmailAddressId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [EntityId] INT DEFAULT -1,
+  [DespatchDocumentId] INT DEFAULT 0, [Email] NVARCHAR(MAX) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[EntityType] (
+  [EntityTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [EntityTypeDescription] NVARCHAR(50) DEFAULT '',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [DeletedDate] DATETIME DEFAULT '20991231'
+)
+GO
+CREATE TABLE [dbo].[ExternalPackScan] (
+  [ExternalPackScanId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackNumber] NVARCHAR(10) DEFAULT '',
+  [Weight] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL, [Processed] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[Facility] (
+  [FacilityId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [FacilityCode] NVARCHAR(10) DEFAULT '',
+  [FacilityDescription] NVARCHAR(50) DEFAULT '', [FacilityTypeId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [IpNumber] NVARCHAR(20) DEFAULT '', [EntityId] INT DEFAULT -1,
+  [CustomerGroupId] INT DEFAULT -1, [PackerId] INT DEFAULT -1, [GraderId] INT DEFAULT -1,
+  [LabelAddressText] NVARCHAR(MAX) DEFAULT '', [AutoTransfer] BIT DEFAULT 0,
+  [TransferToFacilityId] INT DEFAULT -1, [FreightPayeeCode] NVARCHAR(10) DEFAULT '',
+  [AutoLoadAndTransfer] BIT DEFAULT 0, [WeightOnInwardsReceipt] BIT DEFAULT 0,
+  [EnableSiteToSiteTransfers] BIT DEFAULT 0, [AccountingBranchId] INT DEFAULT -1,
+  [MarketCreditSystemCode] NVARCHAR(20) DEFAULT '', [LocationRoomID] INT DEFAULT -1,
+  [UseDetailsForDocs] BIT DEFAULT 0, [ReportAddress] NVARCHAR(MAX) DEFAULT '', [Phone] NVARCHAR(50) DEFAULT '',
+  [Fax] NVARCHAR(50) DEFAULT '', [Email] NVARCHAR(50) DEFAULT '', [WebAddress] NVARCHAR(50) DEFAULT '',
+  [GSTNumber] NVARCHAR(50) DEFAULT '', [ABNNumber] NVARCHAR(50) DEFAULT '', [Logo] VARBINARY(MAX),
+  [BankDetails] NVARCHAR(MAX) DEFAULT '', [RepName] NVARCHAR(50) DEFAULT '',
+  [SpecifyTransferValidation] BIT DEFAULT 0, [StrictTransferValidation] BIT DEFAULT 0,
+  [RegionId] INT DEFAULT -1, [InwardsCustomFileFormatId] INT DEFAULT -1,
+  [EnableInwardsReceiptEdi] BIT DEFAULT 0, [DespatchCustomFileFormatId] INT DEFAULT -1,
+  [EnableDespatchEdi] BIT DEFAULT 0, [InwardsEdiDeliveryMethodId] INT DEFAULT -1,
+  [EnablePackrunEdi] BIT DEFAULT 0, [DespatchEdiDeliveryMethodId] INT DEFAULT -1,
+  [PackrunCustomFileFormatId] INT DEFAULT -1, [PackrunEdiDeliveryMethodId] INT DEFAULT -1,
+  [InwardsEdiReportFormatId] INT DEFAULT 0, [PackrunEdiReportFormatId] INT DEFAULT 0,
+  [DespatchEdiReportFormatId] INT DEFAULT 0, [EDIName] NVARCHAR(50) DEFAULT '',
+  [ExternalPackagingAccount] NVARCHAR(40) DEFAULT '', [TwoICPhone] NVARCHAR(40) DEFAULT '',
+  [TwoICEmail] NVARCHAR(40) DEFAULT '', [TwoICAddress] NVARCHAR(MAX) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[FacilityCostsTemplate] (
+  [FacilityCostsTemplateId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [FacilityId] INT DEFAULT -1,
+  [OperationalCostTemplateId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[FacilityDaysToArrive] (
+  [FacilityDaysToArriveId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [FacilityId] INT DEFAULT -1,
+  [PortId] INT DEFAULT -1, [DaysToArrive] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[FacilityDespatchEDIReportFormat] (
+  [FacilityDespatchEDIReportFormatId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [FacilityId] INT DEFAULT -1,
+  [DespatchEDIReportFormatId] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[FacilityTwoICConfiguration] (
+  [FacilityTwoICConfigurationId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [FacilityId] INT DEFAULT -1,
+  [PackagingMaterialSupplierId] INT DEFAULT -1, [SupplierAccountNumber] NVARCHAR(50) DEFAULT '',
+  [AccountId] NVARCHAR(100) DEFAULT '', [DocketPrefix] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[FacilityType] (
+  [FacilityTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [FacilityTypeCode] NVARCHAR(10) DEFAULT '',
+  [FacilityTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[FacilityUserMapping] (
+  [FacilityUserMappingId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [FacilityId] INT DEFAULT -1,
+  [AppUserId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[FairTradeRate] (
+  [FairTradeRateId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [RatePerPack] DECIMAL(18,4) DEFAULT 0.0,
+  [StartDate] DATETIME DEFAULT GETDATE(), [EndDate] DATETIME DEFAULT '20991231',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[FieldPackQuality] (
+  [FieldPackQualityId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [FieldPackQualityCode] NVARCHAR(20) DEFAULT '',
+  [FieldPackQualityDescription] NVARCHAR(50) DEFAULT '', [ExportCode] NVARCHAR(20) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[FileObjectType] (
+  [FileObjectTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [FileObjectTypeCode] NVARCHAR(10) DEFAULT '',
+  [FileObjectTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[FixedLabelTemplate] (
+  [FixedLabelTemplateId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [FixedLabelTemplateDescription] NVARCHAR(100) DEFAULT '', [EvdaniaLabelId] NVARCHAR(5) DEFAULT '',
+  [TemplateLayout] NVARCHAR(MAX) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [PrintFromByte] BIT DEFAULT 0, [TemplateFilePath] NVARCHAR(MAX) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[FreightCharge] (
+  [FreightChargeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [FreightChargeCode] NVARCHAR(10) DEFAULT '',
+  [FreightChargeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [FreightChargeTypeId] INT DEFAULT -1, [EDIFreightPaymentMethod] NVARCHAR(50) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[FreightChargeType] (
+  [FreightChargeTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [FreightChargeTypeCode] NVARCHAR(50) DEFAULT '',
+  [FreightChargeTypeDescription] NVARCHAR(100) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[FreightEdiExportFormat] (
+  [FreightEdiExportFormatId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [FreightEdiExportFormatCode] NVARCHAR(20) DEFAULT '',
+  [FreightEdiExportFormatDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [FreightEdiUrl] NVARCHAR(MAX) DEFAULT '', [FreightEdiUsername] NVARCHAR(50) DEFAULT '',
+  [FreightEdiPassword] NVARCHAR(50) DEFAULT '', [ExportFolder] NVARCHAR(100) DEFAULT '',
+  [EmailAddress] NVARCHAR(MAX) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[FreightForwarder] (
+  [FreightForwarderId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [FreightForwarderCode] NVARCHAR(20) DEFAULT '',
+  [FreightForwarderDescription] NVARCHAR(50) DEFAULT '', [EntityId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[FreightLeg] (
+  [FreightLegId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [DespatchId] INT DEFAULT -1,
+  [SourceFacilityId] INT DEFAULT -1, [DestinationFacilityId] INT DEFAULT -1, [CustomerId] INT DEFAULT -1,
+  [TransportCompanyId] INT DEFAULT -1, [Rate] DECIMAL(18,4) DEFAULT 0.0, [FuelLevy] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [FreightLegDate] DATETIME DEFAULT GETDATE(),
+  [FreightLegInvoiceId] INT DEFAULT -1, [FreightLegNumber] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[FreightLegInvoice] (
+  [FreightLegInvoiceId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [TransportCompanyId] INT DEFAULT -1,
+  [InvoiceNumber] NVARCHAR(20) DEFAULT '', [InvoiceDate] DATETIME DEFAULT '20991231',
+  [PaymentDueDate] DATETIME DEFAULT '20991231', [Total] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[FreightLegTemplate] (
+  [FreightLegTemplateId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [FreightLegTemplateSetId] INT DEFAULT -1,
+  [SourceFacilityId] INT DEFAULT -1, [DestinationFacilityId] INT DEFAULT -1, [CustomerId] INT DEFAULT -1,
+  [TransportCompanyId] INT DEFAULT -1, [Rate] DECIMAL(18,4) DEFAULT 0.0, [FuelLevy] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[FreightLegTemplateSet] (
+  [FreightLegTemplateSetId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [FreightLegTemplateSetCode] NVARCHAR(20) DEFAULT '',
+  [FreightLegTemplateSetDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[FreightTimes] (
+  [FreightTimesId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [TransportCompanyId] INT DEFAULT -1,
+  [FacilityId] INT DEFAULT -1, [DeliveryRegionId] INT DEFAULT -1, [Days] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[FreshInsightsDataConfiguration] (
+  [FreshInsightsDataConfigurationId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [FreshInsightsDataConfigurationCode] NVARCHAR(50) DEFAULT '',
+  [FreshInsightsDataConfigurationDescription] NVARCHAR(50) DEFAULT '',
+  [FreshInsightsDataConfigurationTypeId] INT DEFAULT 0, [APIURL] NVARCHAR(200) DEFAULT '',
+  [ContractId] INT DEFAULT 0, [ImportFrequency] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [APIKey] NVARCHAR(50) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[FreshInsightsDataConfigurationType] (
+  [FreshInsightsDataConfigurationTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [FreshInsightsDataConfigurationTypeCode] NVARCHAR(50) DEFAULT '',
+  [FreshInsightsDataConfigurationTypeDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[FreshPlatformReportConfiguration] (
+  [FreshPlatformReportConfigurationId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [FreshPlatformReportTypeId] INT DEFAULT 0, [Facilityid] INT DEFAULT -1,
+  [FreshPlatformAssessmentTypeId] INT DEFAULT 0, [FreshPlatformFacility] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [ProduceId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[FreshPlatformReportFilter] (
+  [FreshPlatformReportFilterId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [FreshPlatformReportConfigurationId] INT DEFAULT 0, [FreshPlatformReportFilterTypeId] INT DEFAULT 0,
+  [FreshPlatformReportAttributeTypeId] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[FreshPlatformReportFilterMap] (
+  [FreshPlatformReportFilterMapId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [FreshPlatformReportFilterTypeId] INT DEFAULT 0, [FreshPlatformAttributeTypeId] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[FreshPlatformReportFilterType] (
+  [FreshPlatformReportFilterTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [FreshPlatformReportFilterTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[FreshPlatformReportType] (
+  [FreshPlatformReportTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [FreshPlatformReportTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[FruitLabel] (
+  [FruitLabelId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [FruitLabelCode] NVARCHAR(10) DEFAULT '',
+  [FruitLabelDescription] NVARCHAR(MAX) DEFAULT '', [PLU] NVARCHAR(50) DEFAULT '',
+  [Databar] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Functionality] (
+  [FunctionalityId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [FunctionalityType] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[GardeLinApiConnection] (
+  [GardeLinApiConnectionId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [GardeLinApiUrl] NVARCHAR(MAX) DEFAULT '',
+  [GardeLinApiKey] NVARCHAR(MAX) DEFAULT '', [GardeLinApiKeySecret] NVARCHAR(MAX) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [GardeLinApiConnectionCode] NVARCHAR(20) DEFAULT '',
+  [SupplierSuffix] NVARCHAR(20) DEFAULT '', [DefaultSupplierId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[GardeLinApiConnectionFacility] (
+  [GardeLinApiConnectionFacilityId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [GardeLinApiConnectionId] INT DEFAULT -1, [FacilityId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[GardeLinApiConnectionInwardReceiptCharacteristic] (
+  [GardeLinApiConnectionInwardReceiptCharacteristicId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [GardeLinApiConnectionId] INT DEFAULT -1, [CharacteristicTypeId] INT DEFAULT 0,
+  [CharacteristicValues] NVARCHAR(MAX) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[GardeLinApiConnectionMarketer] (
+  [GardeLinApiConnectionMarketerId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [GardeLinApiConnectionId] INT DEFAULT -1, [MarketerId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[GardeLinApiConnectionPackSummaryCharacteristic] (
+  [GardeLinApiConnectionPackSummaryCharacteristicId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [GardeLinApiConnectionId] INT DEFAULT -1, [CharacteristicTypeId] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [CharacteristicValues] NVARCHAR(MAX) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[GardeLinApiConnectionSohCharacteristic] (
+  [GardeLinApiConnectionSohCharacteristicId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [GardeLinApiConnectionId] INT DEFAULT -1, [CharacteristicTypeId] INT DEFAULT 0,
+  [CharacteristicValues] NVARCHAR(MAX) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[GardeLinExportRule] (
+  [GardeLinExportRuleId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [GardeLinExportRuleCode] NVARCHAR(20) DEFAULT '', [GardeLinExportRuleDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Grade] (
+  [GradeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [GradeCode] NVARCHAR(10) DEFAULT '',
+  [GradeDescription] NVARCHAR(MAX) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [Marketable] BIT DEFAULT 0, [IsRegrade] BIT DEFAULT 0, [IsWaste] BIT DEFAULT 0, [Tag] NVARCHAR(5) DEFAULT '',
+  [IncludeInSizeProfile] BIT DEFAULT 0, [ExcludeFromThroughputRateAdjustements] BIT DEFAULT 0,
+  [ALRATRACode] NVARCHAR(50) DEFAULT '', [SortOrder] INT DEFAULT 0, [SendAsKgsToALRATRA] BIT DEFAULT 0,
+  [ReportingCode] NVARCHAR(10) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[Grader] (
+  [GraderId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [GraderCode] NVARCHAR(15) DEFAULT '',
+  [GraderDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [PackActivationRequired] BIT DEFAULT 0, [FacilityId] INT DEFAULT -1, [ShowOnEvdaniaBintip] BIT DEFAULT 0,
+  [CommsMethodId] INT DEFAULT 0, [IpAddress] NVARCHAR(20) DEFAULT '', [Port] INT DEFAULT 0,
+  [StayConnectedToPrinters] BIT DEFAULT 0, [WorkstationName] NVARCHAR(100) DEFAULT '',
+  [RecurringPackrun] BIT DEFAULT 0, [PackrunCreationFrequencyId] INT DEFAULT 0, [PlantingId] INT DEFAULT -1,
+  [BatchId] INT DEFAULT -1, [GraderTemplateId] INT DEFAULT 0, [PackrunTypeId] INT DEFAULT -1,
+  [EnableDistanceFilling] BIT DEFAULT 0, [EnableWeightAtPackjob] BIT DEFAULT 0,
+  [AutoPopulateReferenceOnBinFilling] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[GraderDrop] (
+  [GraderDropID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [GraderID] INT DEFAULT -1,
+  [GraderDropCode] NVARCHAR(10) DEFAULT '', [GraderDropDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [SortOrder] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[GrowerCodeType] (
+  [GrowerCodeTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [GrowerCodeTypeCode] NVARCHAR(20) DEFAULT '',
+  [GrowerCodeTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[GrowerPayment] (
+  [GrowerPaymentID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [InvoiceNumber] NVARCHAR(50) DEFAULT '',
+  [InvoiceDate] DATETIME DEFAULT '20991231', [PaymentRunID] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [PackrunID] INT DEFAULT -1, [Exported] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[GrowerPaymentDeductionLine] (
+  [GrowerPaymentDeductionLineID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [GrowerPaymentID] INT DEFAULT 0,
+  [DeductionTypeID] INT DEFAULT 0, [ProductID] INT DEFAULT -1, [Rate] DECIMAL(18,4) DEFAULT 0.0,
+  [Total] DECIMAL(18,4) DEFAULT 0.0, [GST] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [Quantity] DECIMAL(18,4) DEFAULT 0.0
+)
+GO
+CREATE TABLE [dbo].[GrowerPaymentIncomeLine] (
+  [GrowerPaymentIncomeLineID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [GrowerPaymentID] INT DEFAULT 0,
+  [ProductID] INT DEFAULT -1, [Quantity] DECIMAL(18,4) DEFAULT 0.0, [Rate] DECIMAL(18,4) DEFAULT 0.0,
+  [Total] DECIMAL(18,4) DEFAULT 0.0, [GST] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[GrowerReturn] (
+  [GrowerReturnId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [OrderId] INT DEFAULT -1,
+  [OrderLineId] INT DEFAULT -1, [Quantity] INT DEFAULT 0, [UnitPrice] DECIMAL(18,4) DEFAULT 0.0,
+  [PaymentDate] DATETIME DEFAULT '20991231', [Exported] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [SupplierId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[GrowingMethod] (
+  [GrowingMethodId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [Code] NVARCHAR(MAX) DEFAULT '',
+  [Description] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [AlternativeCode] NVARCHAR(10) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[GrowingRegion] (
+  [GrowingRegionId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [GrowingRegionCode] NVARCHAR(20) DEFAULT '',
+  [GrowingRegionDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[GSTRate] (
+  [GSTRateID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [StartDate] DATETIME DEFAULT GETDATE(),
+  [EndDate] DATETIME DEFAULT '20991231', [Rate] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [AccountingCode] NVARCHAR(15) DEFAULT '',
+  [AccountingDescription] NVARCHAR(50) DEFAULT '', [TaxType] NVARCHAR(15) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[HandlingUnit] (
+  [HandlingUnitId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [HandlingUnitTypeId] INT DEFAULT -1,
+  [HandlingUnitCode] NVARCHAR(20) DEFAULT '', [HandlingUnitDescription] NVARCHAR(MAX) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [ChargeRate] DECIMAL(18,4) DEFAULT 0.0,
+  [TareWeight] DECIMAL(18,4) DEFAULT 0.0, [EmptyContainerTypeId] INT DEFAULT -1,
+  [PackagingMaterialId] INT DEFAULT -1, [HireEquipmentCode] NVARCHAR(40) DEFAULT '',
+  [FillByWeight] BIT DEFAULT 0, [CountUnitsAtPalletLevel] BIT DEFAULT 0, [GlCode] NVARCHAR(100) DEFAULT '',
+  [ShowOnDespatchReport] BIT DEFAULT 0, [HireEquipmentRef] NVARCHAR(40) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[HandlingUnitType] (
+  [HandlingUnitTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [HandlingUnitTypeCode] NVARCHAR(10) DEFAULT '',
+  [HandlingUnitTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [ProductionModifier] DECIMAL(18,4) DEFAULT 0.0
+)
+GO
+CREATE TABLE [dbo].[HardwareCommsMethod] (
+  [HardwareCommsMethodId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [HardWareCommsMethodCode] NVARCHAR(20) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[HardwareDataFormat] (
+  [HardwareDataFormatId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [HardwareDataFormatCode] NVARCHAR(20) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[HardwarePeripheral] (
+  [HardwarePeripheralId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [HardwarePeripheralCode] NVARCHAR(20) DEFAULT '', [HardwarePeripheralDescription] NVARCHAR(50) DEFAULT '',
+  [HardwareCommsMethodId] INT DEFAULT 0, [HardwareDataFormatId] INT DEFAULT 0,
+  [IPAddress] NVARCHAR(20) DEFAULT '', [Port] INT DEFAULT 0, [ComPort] NVARCHAR(20) DEFAULT '',
+  [BaudRate] INT DEFAULT 0, [DataBits] INT DEFAULT 0, [Parity] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[HarvestEvent] (
+  [HarvestEventId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [HarvestEventDate] DATETIME DEFAULT '20991231',
+  [NoOfCardsPrinted] INT DEFAULT 0, [PlantingId] INT DEFAULT -1, [ProductId] INT DEFAULT -1,
+  [PalletTypeId] INT DEFAULT -1, [FacilityId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [PickDateStart] DATETIME DEFAULT '20991231', [PickDateEnd] DATETIME DEFAULT '20991231',
+  [HarvestEventCode] INT DEFAULT 0, [BinCardComment] NVARCHAR(MAX) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[HarvestEventPickDate] (
+  [HarvestEventPickDateId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [HarvestEventId] INT DEFAULT -1,
+  [PickDateStart] DATETIME DEFAULT '20991231', [PickDateEnd] DATETIME DEFAULT '20991231',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[IdentifyingTag] (
+  [IdentifyingTagId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [IdentifyingTagCode] NVARCHAR(50) DEFAULT '',
+  [IdentifyingTagDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [TagTypeId] INT DEFAULT 1, [PalletTypeFilter] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[ImportProductMapping] (
+  [ImportProductMappingId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProductId] INT DEFAULT -1,
+  [InventoryImportFormatId] INT DEFAULT 0, [MappingCode] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[InspectionLocation] (
+  [InspectionLocationId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [InspectionLocationCode] NVARCHAR(15) DEFAULT '', [InspectionLocationName] NVARCHAR(50) DEFAULT '',
+  [InspectionLocationAddress] NVARCHAR(MAX) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[InspectionOperator] (
+  [InspectionOperatorId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [InspectionOperatorCode] NVARCHAR(50) DEFAULT '', [InspectionOperatorDescription] NVARCHAR(MAX) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[InstoreProductInwardSummary] (
+  [InstoreProductInwardSummaryId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [InwardsReceiptId] INT DEFAULT -1,
+  [ProductId] INT DEFAULT -1, [BatchId] INT DEFAULT -1, [HarvestDate] DATETIME DEFAULT '20991231',
+  [PickTypeId] INT DEFAULT -1, [InwardsQuantity] DECIMAL(18,4) DEFAULT 0.0,
+  [InwardsWeight] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[InstoreProductPackedSummary] (
+  [InstoreProductPackedSummaryId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [InstoreProductInwardSummaryId] INT DEFAULT 0, [PalletLineId] INT DEFAULT -1,
+  [PackedWeight] DECIMAL(18,4) DEFAULT 0.0, [PackedQuantity] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[IntendedRunType] (
+  [IntendedRunTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [IntendedRunTypeCode] NVARCHAR(10) DEFAULT '',
+  [IntendedRunTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[InventoryImportFormat] (
+  [InventoryImportFormatId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [InventoryImportFormatCode] NVARCHAR(10) DEFAULT '',
+  [InventoryImportFormatDescription] NVARCHAR(50) DEFAULT '', [RequiresMapping] BIT DEFAULT 0,
+  [FileImportPath] NVARCHAR(100) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[InvoiceApproval] (
+  [InvoiceApprovalId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [InvoiceTypeId] INT DEFAULT -1,
+  [InvoiceId] INT DEFAULT 0, [AppUserId] INT DEFAULT -1, [DateApproved] DATETIME DEFAULT '20991231',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[InvoiceConfiguration] (
+  [InvoiceConfigurationId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [InvoiceTypeId] INT DEFAULT -1,
+  [RequiresApproval] BIT DEFAULT 0, [AutoEmail] BIT DEFAULT 0, [AllowApprovalFromFinalisation] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [BypassEmailDialog] BIT DEFAULT 0,
+  [EmailSender] NVARCHAR(100) DEFAULT '', [EmailSubject] NVARCHAR(100) DEFAULT '',
+  [EmailBody] NVARCHAR(MAX) DEFAULT '', [UseDefault] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[InvoiceNumberFormat] (
+  [InvoiceNumberFormatId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [InvoiceNumberFormatDescription] NVARCHAR(MAX) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[InvoiceType] (
+  [InvoiceTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [InvoiceTypeCode] NVARCHAR(50) DEFAULT '',
+  [InvoiceTypeDescription] NVARCHAR(100) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[InwardReceiptCharacteristic] (
+  [InwardReceiptCharacteristicId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [InwardReceiptCharacteristicDescription] NVARCHAR(100) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[InwardsBin] (
+  [InwardsBinId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [InwardsReceiptId] INT DEFAULT -1,
+  [BinNumber] INT DEFAULT 0, [ProductStatusId] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [ExternalReference] NVARCHAR(50) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[InwardsBinLine] (
+  [InwardsBinLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [InwardsBinId] INT DEFAULT 0,
+  [ProductId] INT DEFAULT -1, [PlantingId] INT DEFAULT -1, [ProductStatusId] INT DEFAULT 0,
+  [PackrunId] INT DEFAULT -1, [Quantity] INT DEFAULT 0, [HarvestDate] DATETIME DEFAULT '20991231',
+  [TippedDate] DATETIME DEFAULT '20991231', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[InwardsReceipt] (
+  [InwardsReceiptId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SupplierId] INT DEFAULT -1,
+  [SourceFacilityId] INT DEFAULT -1, [InwardsReceiptNumber] NVARCHAR(15) DEFAULT '',
+  [DestinationFacilityId] INT DEFAULT -1, [Truck] NVARCHAR(50) DEFAULT '', [InwardsReceiptTypeId] INT DEFAULT 0,
+  [Driver] NVARCHAR(50) DEFAULT '', [ReceiptedDate] DATETIME DEFAULT '20991231',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [ExternalLoadNumber] NVARCHAR(50) DEFAULT '',
+  [ExternalLoadRef] NVARCHAR(50) DEFAULT '', [ImportedFromFile] BIT DEFAULT 0,
+  [ImportFileName] NVARCHAR(100) DEFAULT '', [ChargeableFreight] BIT DEFAULT 0, [EdiExported] BIT DEFAULT 0,
+  [DestinationPort] NVARCHAR(20) DEFAULT '', [ETA] DATETIME DEFAULT '20991231',
+  [TransportCompanyId] INT DEFAULT -1, [PickGangId] INT DEFAULT -1, [TransportCost] DECIMAL(18,4) DEFAULT 0.0,
+  [Comment] NVARCHAR(MAX) DEFAULT '', [InwardsReceiptStatusId] INT DEFAULT 3, [ShipmentId] INT DEFAULT -1,
+  [HarvestDate] DATETIME DEFAULT '20991231', [LotNumber] NVARCHAR(50) DEFAULT '',
+  [MasterPurchaseOrderID] INT DEFAULT -1, [Liquidated] BIT DEFAULT 0,
+  [LiquidatedDate] DATETIME DEFAULT '20991231', [IntendedRunTypeId] INT DEFAULT -1, [PickTypeId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[InwardsReceiptFileFormat] (
+  [InwardsReceiptFileFormatId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [InwardsReceiptFileFormatDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[InwardsReceiptHandlingUnitSummary] (
+  [InwardsReceiptHandlingUnitSummaryId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [InwardsReceiptId] INT DEFAULT -1, [HandlingUnitId] INT DEFAULT -1, [Quantity] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[InwardsReceiptPack] (
+  [InwardsReceiptPackId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackId] INT DEFAULT 0,
+  [PalletId] INT DEFAULT -1, [InwardsReceiptId] INT DEFAULT -1, [FacilityId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [ProductIssueLineId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[InwardsReceiptPackagaingMaterialSummary] (
+  [InwardsReceiptPackagaingMaterialSummaryId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [InwardsReceiptId] INT DEFAULT -1, [PackagingMaterialId] INT DEFAULT -1, [Quantity] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[InwardsReceiptPallet] (
+  [InwardsReceiptPalletId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [InwardsReceiptId] INT DEFAULT -1,
+  [PalletId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[InwardsReceiptPalletSummary] (
+  [InwardsReceiptPalletSummaryId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [InwardsReceiptId] INT DEFAULT -1,
+  [PalletTypeId] INT DEFAULT -1, [Quantity] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[InwardsReceiptStatus] (
+  [InwardsReceiptStatusId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [InwardsReceiptStatusCode] NVARCHAR(50) DEFAULT '', [InwardsReceiptStatusDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[InwardsReceiptType] (
+  [InwardsReceiptTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [InwardsReceiptTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[InwardsTrans] (
+  [InwardsTransId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [TransHeaderId] INT DEFAULT 0,
+  [InwardsBinId] INT DEFAULT 0, [InwardsReceiptId] INT DEFAULT -1, [BinNumber] INT DEFAULT 0,
+  [InwardsBinLineId] INT DEFAULT 0, [ProductId] INT DEFAULT -1, [PlantingId] INT DEFAULT -1,
+  [ProductStatusId] INT DEFAULT 0, [PackrunId] INT DEFAULT -1, [Quantity] INT DEFAULT 0,
+  [HarvestDate] DATETIME DEFAULT '20991231', [TippedDate] DATETIME DEFAULT '20991231',
+  [SupplierId] INT DEFAULT -1, [Truck] NVARCHAR(50) DEFAULT '', [Driver] NVARCHAR(50) DEFAULT '',
+  [ReceiptedDate] DATETIME DEFAULT '20991231', [ConsignmentId] INT DEFAULT 0, [ChargableFreight] BIT DEFAULT 0,
+  [InwardsReceiptNumber] NVARCHAR(15) DEFAULT '', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [ExternalReference] NVARCHAR(50) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[ItemBrand] (
+  [ItemBrandId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ItemBrandCode] NVARCHAR(10) DEFAULT '',
+  [ItemBrandDescription] NVARCHAR(MAX) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[LabelledEnum] (
+  [LabelledEnumId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [LabelledEnumCode] NVARCHAR(10) DEFAULT '',
+  [LabelledEnumDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[LabelPrinterDefaults] (
+  [LabelPrinterDefaultsId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [AppUserId] INT DEFAULT -1,
+  [PrinterId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [LabelTypeId] INT DEFAULT -1, [PrintingStationId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[LabelType] (
+  [LabelTypeID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [LabelTypeDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [LayoutDefinition] NVARCHAR(MAX) DEFAULT '',
+  [LabelTypeColour] INT DEFAULT 0, [PrePrinted] BIT DEFAULT 0, [PerPageX] INT DEFAULT 0,
+  [PerPageY] INT DEFAULT 0, [FixedLabel] BIT DEFAULT 0, [FixedLabelTemplateId] INT DEFAULT -1,
+  [LabelTypeFormatId] INT DEFAULT 0, [RequiresAdditionalFields] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[LabelTypeFormat] (
+  [LabelTypeFormatId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [LabelTypeFormatDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[LabourPieceRateType] (
+  [LabourPieceRateTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [LabourPieceRateTypeCode] NVARCHAR(10) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[LabourRole] (
+  [LabourRoleId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [LabourRoleCode] NVARCHAR(10) DEFAULT '',
+  [LabourRoleDescription] NVARCHAR(50) DEFAULT '', [DefaultRate] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [PieceRate] BIT DEFAULT 0, [LabourPieceRateTypeId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[LabourRoleOffset] (
+  [LabourRoleOffsetId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [LabourRoleOffsetCode] NVARCHAR(50) DEFAULT '',
+  [LabourRoleOffsetDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[LabourTemplate] (
+  [LabourTemplateId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [LabourTemplateCode] NVARCHAR(10) DEFAULT '',
+  [LabourTemplateDescription] NVARCHAR(50) DEFAULT '', [LabourTemplateTypeId] INT DEFAULT 0,
+  [FacilityId] INT DEFAULT -1, [GraderId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[LabourTemplateRole] (
+  [LabourTemplateRoleId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [LabourTemplateId] INT DEFAULT 0,
+  [LabourRoleId] INT DEFAULT 0, [LabourUnits] DECIMAL(18,4) DEFAULT 0.0,
+  [DefaultRate] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[LabourTemplateType] (
+  [LabourTemplateTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [LabourTemplateTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Levy] (
+  [LevyId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [LevyCode] NVARCHAR(20) DEFAULT '',
+  [LevyDescription] NVARCHAR(50) DEFAULT '', [Rate] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[LevyProduce] (
+  [LevyProduceId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [LevyId] INT DEFAULT 0, [ProduceId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[LinkVariety] (
+  [LinkVarietyId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PrimaryVarietyId] INT DEFAULT -1,
+  [LinkedVarietyId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[LocationColumn] (
+  [LocationColumnId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [LocationColumnCode] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[LocationHeight] (
+  [LocationHeightId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [LocationHeightCode] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[LocationHeightRacking] (
+  [LocationHeightRackingId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [RackingHeight] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[LocationRoom] (
+  [LocationRoomId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [LocationRoomCode] NVARCHAR(10) DEFAULT '',
+  [LocationRoomDescription] NVARCHAR(50) DEFAULT '', [FacilityId] INT DEFAULT -1, [Columns] INT DEFAULT 0,
+  [ColumnCapacity] INT DEFAULT 0, [CapacityValidation] BIT DEFAULT 0, [AllowRoomOnly] BIT DEFAULT 0,
+  [AllowRowOnly] BIT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [IsCoolstoreMapRoom] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[LocationRoomArea] (
+  [LocationRoomAreaId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [LocationRoomAreaCode] NVARCHAR(10) DEFAULT '',
+  [LocationRoomId] INT DEFAULT -1, [LocationRoomOrientationId] INT DEFAULT 0,
+  [LocationRoomDoorLocationId] INT DEFAULT 0, [X] INT DEFAULT 0, [Y] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [LocationRoomRowCodePositionID] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[LocationRoomDoorLocation] (
+  [LocationRoomDoorLocationId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [LocationRoomDoorLocation] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[LocationRoomOrientation] (
+  [LocationRoomOrientationId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [LocationRoomOrientationDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[LocationRoomRowCodePosition] (
+  [LocationRoomRowCodePositionID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [LocationRoomRowCodePositionDescription] NVARCHAR(30) DEFAULT '', [LocationRoomOrientationID] INT DEFAULT 0,
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [DeletedDate] DATETIME DEFAULT '20991231',
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[LocationRow] (
+  [LocationRowId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [LocationRowCode] NVARCHAR(10) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [LocationRowTypeId] INT DEFAULT 0, [LocationRoomAreaId] INT DEFAULT 0,
+  [Columns] INT DEFAULT 0, [Height] NVARCHAR(8) DEFAULT '', [PalletRacking] NVARCHAR(10) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[LocationRowToLocationColumn] (
+  [LocationRowToLocationColumnId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [LocationRowId] INT DEFAULT -1,
+  [LocationColumnId] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[LocationRowToLocationHeight] (
+  [LocationRowToLocationHeightId] INT NOT NULL PRIMARY KEY, [LocationRowId] INT DEFAULT -1,
+  [LocationHeightId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[LocationRowToLocationHeightRacking] (
+  [LocationRowToLocationHeightRackingId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [LocationRowId] INT DEFAULT -1,
+  [LocationHeightRackingId] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[LocationRowType] (
+  [LocationRowTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [LocationRowTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[LossType] (
+  [LossTypeID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [LossTypeDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Market] (
+  [MarketId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [MarketCode] NVARCHAR(10) DEFAULT '',
+  [MarketDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [Declaration] NVARCHAR(MAX) DEFAULT '', [RequiresDOC] BIT DEFAULT 0, [HeatTreatmentRequired] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[Marketer] (
+  [MarketerId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [MarketerCode] NVARCHAR(10) DEFAULT '',
+  [MarketerDescription] NVARCHAR(MAX) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [MarketerAddress] NVARCHAR(MAX) DEFAULT '', [UseDetailsForDespatchDocuments] BIT DEFAULT 0,
+  [ReportAddress] NVARCHAR(MAX) DEFAULT '', [Phone] NVARCHAR(50) DEFAULT '', [Fax] NVARCHAR(50) DEFAULT '',
+  [Email] NVARCHAR(50) DEFAULT '', [WebAddress] NVARCHAR(50) DEFAULT '', [GSTNumber] NVARCHAR(50) DEFAULT '',
+  [ABNNumber] NVARCHAR(50) DEFAULT '', [Logo] VARBINARY(MAX), [BankDetails] NVARCHAR(MAX) DEFAULT '',
+  [UseCustomOrderNumber] BIT DEFAULT 0, [ExcludeFromAccountingExport] BIT DEFAULT 0,
+  [IsParentMarketer] BIT DEFAULT 0, [ParentMarketerId] INT DEFAULT -1, [UseDetailsForCreditNotes] BIT DEFAULT 0,
+  [DefaultOrderDocumentEmailAddress] NVARCHAR(MAX) DEFAULT '', [PortCode] NVARCHAR(50) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[MarketerToCustomerGroup] (
+  [MarketerToCustomerGroupId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [MarketerId] INT DEFAULT -1,
+  [CustomerGroupId] INT DEFAULT -1, [VendorNumber] NVARCHAR(20) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[MarketStoreTaxInvoiceFormat] (
+  [MarketStoreTaxInvoiceFormatId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [MarketStoreTaxInvoiceCode] NVARCHAR(20) DEFAULT '',
+  [MarketStoreTaxInvoiceDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[MarketVarietyDocs] (
+  [MarketVarietyDocsId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProduceId] INT DEFAULT -1,
+  [VarietyId] INT DEFAULT -1, [MarketId] INT DEFAULT -1, [ImportPermitNumber] NVARCHAR(50) DEFAULT '',
+  [AdditionalDeclaration] NVARCHAR(MAX) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL, [PortId] INT DEFAULT -1,
+  [ShipmentTypeId] INT DEFAULT -1, [ExpiryDate] DATETIME DEFAULT '20991231', [CustomerId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[MasterPurchaseOrder] (
+  [MasterPurchaseOrderId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [MasterPurchaseOrderNumber] NVARCHAR(50) DEFAULT '', [InvoiceNumber] NVARCHAR(50) DEFAULT '',
+  [SourceFacilityId] INT DEFAULT -1, [SupplierId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [CustomerPO] NVARCHAR(25) DEFAULT '', [SupplierPO] NVARCHAR(25) DEFAULT '', [FreightChargeId] INT DEFAULT -1,
+  [PaymentTermsId] INT DEFAULT -1, [DateOrdered] DATETIME DEFAULT '20991231', [BillToCustomerId] INT DEFAULT -1,
+  [ShipOnDate] DATETIME DEFAULT '20991231', [BillToAddressId] INT DEFAULT -1,
+  [DeliverOnDate] DATETIME DEFAULT '20991231', [ShipToCustomerId] INT DEFAULT -1,
+  [TransportCompanyId] INT DEFAULT -1, [ConfirmationNumber] NVARCHAR(25) DEFAULT '',
+  [ShipToAddressId] INT DEFAULT -1, [Notes] NVARCHAR(MAX) DEFAULT '', [OrderId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[MasterPurchaseOrderHandlingUnitSummary] (
+  [MasterPurchaseOrderHandlingUnitSummaryId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [MasterPurchaseOrderId] INT DEFAULT -1, [HandlingUnitID] INT DEFAULT -1, [Quantity] INT DEFAULT 0,
+  [GSTApplicable] BIT DEFAULT 0, [ChargeRate] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[MasterPurchaseOrderOperationalCost] (
+  [MasterPurchaseOrderOperationalCostId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [MasterPurchaseOrderId] INT DEFAULT -1, [SundryCostTypeId] INT DEFAULT -1,
+  [Quantity] DECIMAL(18,4) DEFAULT 0.0, [Rate] DECIMAL(18,4) DEFAULT 0.0, [GSTApplicable] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [VendorId] INT DEFAULT -1, [VendorNumber] NVARCHAR(50) DEFAULT '',
+  [VendorDueDate] DATETIME DEFAULT '20991231', [VendorRate] DECIMAL(18,4) DEFAULT 0.0
+)
+GO
+CREATE TABLE [dbo].[MasterPurchaseOrderPalletTypeSummary] (
+  [MasterPurchaseOrderPalletTypeSummaryId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [MasterPurchaseOrderId] INT DEFAULT -1, [PalletTypeID] INT DEFAULT -1, [Quantity] INT DEFAULT 0,
+  [GSTApplicable] BIT DEFAULT 0, [ChargeRate] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[MasterPurchaseOrderPurchasedProduct] (
+  [MasterPurchaseOrderPurchasedProductId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [MasterPurchaseOrderId] INT DEFAULT -1, [ProductId] INT DEFAULT -1, [Quantity] DECIMAL(18,4) DEFAULT 0.0,
+  [PricePerUnit] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [PalletTypeId] INT DEFAULT -1, [GSTApplicable] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[MobileEntitySyncResult] (
+  [MobileEntitySyncResultId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [MobileEntityTypeId] INT DEFAULT -1,
+  [MobileSyncGuid] UNIQUEIDENTIFIER, [EntityId] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[MobileEntityType] (
+  [MobileEntityTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [MobileEntityTypeCode] NVARCHAR(50) DEFAULT '',
+  [MobileEntityTypeDescription] NVARCHAR(100) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[MyobARJobNumber] (
+  [MyobARJobNumberId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [MyobARJobNumberDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[OfflineReceiptErrorAction] (
+  [OfflineReceiptErrorActionId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [OfflineReceiptErrorActionDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[OfflineReceiptSyncError] (
+  [OfflineReceiptSyncErrorId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [OfflineReceiptSyncStagingId] INT DEFAULT 0, [ReceiptNumber] NVARCHAR(15) DEFAULT '',
+  [PalletNumber] NVARCHAR(9) DEFAULT '', [ErrorDetail] NVARCHAR(MAX) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[OfflineReceiptSyncStaging] (
+  [OfflineReceiptSyncStagingId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [SerializedXmlData] NVARCHAR(MAX) DEFAULT '', [OfflineReceiptSyncStatusId] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [InwardsReceiptId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[OfflineReceiptSyncStatus] (
+  [OfflineReceiptSyncStatusId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [OfflineReceiptSyncStatusDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[OnlineBankingCode] (
+  [OnlineBankingCodeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [BankingCode] NVARCHAR(50) DEFAULT '',
+  [OnlineBankingDescription] NVARCHAR(50) DEFAULT '', [OriginatorName] NVARCHAR(50) DEFAULT '',
+  [OriginatorPartyParticulars] NVARCHAR(50) DEFAULT '', [OriginatorPartyCode] NVARCHAR(50) DEFAULT '',
+  [OriginatorPartyReference] NVARCHAR(50) DEFAULT '', [OtherPartyParticulars] NVARCHAR(50) DEFAULT '',
+  [OtherPartyCode] NVARCHAR(50) DEFAULT '', [OtherPartyReference] NVARCHAR(50) DEFAULT '',
+  [OriginatorPartyParticularsEnumId] INT DEFAULT -1, [OriginatorPartyCodeEnumId] INT DEFAULT -1,
+  [OriginatorPartyReferenceEnumId] INT DEFAULT -1, [OtherPartyParticularsEnumId] INT DEFAULT -1,
+  [OtherPartyCodeEnumId] INT DEFAULT -1, [OtherPartyReferenceEnumId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [Bank] NVARCHAR(2) DEFAULT '', [Branch] NVARCHAR(4) DEFAULT '',
+  [AccountNo] NVARCHAR(7) DEFAULT '', [Suffix] NVARCHAR(3) DEFAULT '', [AccountName] NVARCHAR(100) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[OnlineBankingCodeVariableEnum] (
+  [OnlineBankingCodeVariableEnumId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [OnlineBankingCodeVariableEnumCode] NVARCHAR(50) DEFAULT '',
+  [OnlineBankingCodeVariableEnumDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[OperationalCostCharacteristic] (
+  [OperationalCostCharacteristicId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CharacteristicTypeId] INT DEFAULT 0, [CharacteristicParentId] INT DEFAULT 0,
+  [CharacteristicValue] NVARCHAR(MAX) DEFAULT '', [FromDate] DATETIME DEFAULT '20991231',
+  [ToDate] DATETIME DEFAULT '20991231', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [UniqueParentId] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[OperationalCostGroup] (
+  [OperationalCostGroupId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [OperationalCostGroupCode] NVARCHAR(50) DEFAULT '', [OperationalCostGroupDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[OperationalCostObjectType] (
+  [OperationalCostObjectTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [OperationalCostObjectTypeCode] NVARCHAR(50) DEFAULT '',
+  [OperationalCostObjectTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[OperationalCostTemplate] (
+  [OperationalCostTemplateId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [OperationalCostTemplateCode] NVARCHAR(50) DEFAULT '',
+  [OperationalCostTemplateDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [AddZeroQuantityCosts] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[OperationalCostTemplateLine] (
+  [OperationalCostTemplateLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [OperationalCostTemplateId] INT DEFAULT 0, [SundryCostTypeId] INT DEFAULT -1,
+  [Rate] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [VendorId] INT DEFAULT -1, [Quantity] DECIMAL(18,4) DEFAULT 1.0
+)
+GO
+CREATE TABLE [dbo].[Order] (
+  [OrderID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CustomerID] INT DEFAULT -1, [OrderTypeID] INT DEFAULT -1,
+  [OrderNumber] NVARCHAR(50) DEFAULT '', [PONumber] NVARCHAR(50) DEFAULT '', [VersionNo] INT DEFAULT 0,
+  [OrderStatusID] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [OrderDate] DATETIME DEFAULT '20991231', [RequiredDate] DATETIME DEFAULT '20991231',
+  [Comment] NVARCHAR(MAX) DEFAULT '', [Amount] DECIMAL(18,4) DEFAULT 0.0, [Priced] BIT DEFAULT 0,
+  [DespatchDocComment] NVARCHAR(50) DEFAULT '', [FacilityId] INT DEFAULT -1, [PromotionId] INT DEFAULT -1,
+  [GardeLinRequestId] INT DEFAULT 0, [MarketId] INT DEFAULT -1, [MarketerId] INT DEFAULT -1,
+  [PaymentTerms] NVARCHAR(MAX) DEFAULT '', [DeliveryDocketNumber] NVARCHAR(50) DEFAULT '',
+  [Trade] BIT DEFAULT 0, [AutoTransfer] BIT DEFAULT 0, [ExportPermitNumber] NVARCHAR(50) DEFAULT '',
+  [CustomOrderNumber] NVARCHAR(50) DEFAULT '', [CurrencyId] INT DEFAULT -1,
+  [ExchangeRate] DECIMAL(18,4) DEFAULT 0.0, [WebPortalUserId] INT DEFAULT -1, [PortId] INT DEFAULT -1,
+  [ShipmentTypeId] INT DEFAULT -1, [ImportedFromFile] BIT DEFAULT 0, [ImportFileName] NVARCHAR(MAX) DEFAULT '',
+  [LoadPortId] INT DEFAULT -1, [ShippingCompanyId] INT DEFAULT -1, [VesselId] INT DEFAULT -1,
+  [Voyage] NVARCHAR(50) DEFAULT '', [GardeLinConnectionId] INT DEFAULT -1,
+  [BookingRefNo] NVARCHAR(50) DEFAULT '', [InspectionDate] DATETIME DEFAULT '20991231',
+  [OrderInspected] BIT DEFAULT 0, [ContainerTypeId] INT DEFAULT -1,
+  [ContainerReleaseNo] NVARCHAR(50) DEFAULT '', [CutOff] DATETIME DEFAULT '20991231',
+  [DocumentCutOff] DATETIME DEFAULT '20991231', [TemperatureSetting] DECIMAL(18,4) DEFAULT 0.0,
+  [VentSetting] INT DEFAULT 0, [HumiditySetting] DECIMAL(18,4) DEFAULT 0.0,
+  [WaybillNumber] NVARCHAR(50) DEFAULT '', [PaymentMethodId] INT DEFAULT -1,
+  [FeederShipmentBookingRefNo] NVARCHAR(50) DEFAULT '', [FeederShipmentShippingCompany] NVARCHAR(50) DEFAULT '',
+  [FeederShipmentVesselName] NVARCHAR(50) DEFAULT '', [FeederShipmentVoyage] NVARCHAR(50) DEFAULT '',
+  [TraderId] INT DEFAULT -1, [NotificationEnabled] BIT DEFAULT 0, [NotificationText] NVARCHAR(400) DEFAULT '',
+  [ContainerDepot] NVARCHAR(50) DEFAULT '', [OnlyShowOrderProducts] BIT DEFAULT 0, [CutsComplete] BIT DEFAULT 0,
+  [WholesComplete] BIT DEFAULT 0, [EditStatus] INT DEFAULT -1, [SupplierModuleId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[OrderImportFormat] (
+  [OrderImportFormatId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [OrderImportFormatCode] NVARCHAR(20) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[OrderLine] (
+  [OrderLineID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [LineNumber] NVARCHAR(10) DEFAULT '',
+  [OrderID] INT DEFAULT -1, [ProductID] INT DEFAULT -1, [Quantity] DECIMAL(18,4) DEFAULT 0.0,
+  [OrderUnitTypeID] INT DEFAULT -1, [PricePerUnit] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [Amount] DECIMAL(18,4) DEFAULT 0.0, [DespatchId] INT DEFAULT -1,
+  [GSTApplicable] BIT DEFAULT 0, [IndicativePricePerUnit] DECIMAL(18,4) DEFAULT 0.0,
+  [SupplierId] INT DEFAULT -1, [PackDate] DATETIME DEFAULT '20991231', [RequestLineId] INT DEFAULT 0,
+  [SubCustomerId] INT DEFAULT -1, [OrderedProductOrderLineId] INT DEFAULT -1, [IsOrderedProduct] BIT DEFAULT 0,
+  [Comments] NVARCHAR(100) DEFAULT '', [FacilityId] INT DEFAULT -1, [ExternalLineId] INT DEFAULT 0,
+  [POLineQuantity] DECIMAL(18,4) DEFAULT 0.0
+)
+GO
+CREATE TABLE [dbo].[OrderLinePalletIndicator] (
+  [OrderLinePalletIndicatorId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [OrderLineId] INT DEFAULT -1,
+  [PalletIndicatorId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[OrderMarketClearances] (
+  [OrderMarketClearancesId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [OrderId] INT DEFAULT -1,
+  [MarketId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[OrderSize] (
+  [OrderSizeID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [OrderSizeCode] NVARCHAR(10) DEFAULT '',
+  [OrderSizeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[OrderStatus] (
+  [OrderStatusID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [OrderStatusDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[OrderTemplate] (
+  [OrderTemplateId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [OrderTemplateCode] NVARCHAR(50) DEFAULT '',
+  [OrderTemplateDescription] NVARCHAR(50) DEFAULT '', [OrderTypeId] INT DEFAULT -1, [CustomerId] INT DEFAULT -1,
+  [TransportCompanyId] INT DEFAULT -1, [Comment] NVARCHAR(MAX) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [DestinationFacilityId] INT DEFAULT -1,
+  [SourceFacilityId] INT DEFAULT -1, [EntityAddressId] INT DEFAULT -1, [MarketId] INT DEFAULT -1,
+  [IncludeInMobileOrdering] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[OrderTemplateLine] (
+  [OrderTemplateLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [LineNumber] NVARCHAR(50) DEFAULT '',
+  [OrderTemplateId] INT DEFAULT 0, [ProductId] INT DEFAULT -1, [OrderUnitTypeId] INT DEFAULT -1,
+  [Quantity] DECIMAL(18,4) DEFAULT 0.0, [UnitPrice] DECIMAL(18,4) DEFAULT 0.0,
+  [Amount] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [IsOrderedProduct] BIT DEFAULT 0, [OrderedProductTemplateLineId] INT DEFAULT 0, [FacilityId] INT DEFAULT -1,
+  [Comments] NVARCHAR(100) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[OrderType] (
+  [OrderTypeID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [OrderTypeDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [GLCode] NVARCHAR(50) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[OrderUnitType] (
+  [OrderUnitTypeID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [OrderUnitTypeCode] NVARCHAR(10) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[OrderVariety] (
+  [OrderVarietyId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [OrderVarietyCode] NVARCHAR(MAX) DEFAULT '',
+  [OrderVarietyDescription] NVARCHAR(MAX) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[OrderVersion] (
+  [OrderVersionID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [OrderID] INT DEFAULT -1,
+  [CustomerID] INT DEFAULT -1, [OrderTypeID] INT DEFAULT -1, [OrderNumber] NVARCHAR(50) DEFAULT '',
+  [PONumber] NVARCHAR(50) DEFAULT '', [VersionNo] INT DEFAULT 0, [OrderStatusID] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [OrderDate] DATETIME DEFAULT '20991231',
+  [RequiredDate] DATETIME DEFAULT '20991231', [Comment] NVARCHAR(MAX) DEFAULT '',
+  [Amount] DECIMAL(18,4) DEFAULT 0.0, [Priced] BIT DEFAULT 0, [DespatchDocComment] NVARCHAR(50) DEFAULT '',
+  [FacilityId] INT DEFAULT -1, [PromotionId] INT DEFAULT -1, [GardeLinRequestId] INT DEFAULT 0,
+  [MarketId] INT DEFAULT -1, [MarketerId] INT DEFAULT -1, [PaymentTerms] NVARCHAR(MAX) DEFAULT '',
+  [DeliveryDocketNumber] NVARCHAR(50) DEFAULT '', [Trade] BIT DEFAULT 0, [AutoTransfer] BIT DEFAULT 0,
+  [ExportPermitNumber] NVARCHAR(50) DEFAULT '', [CustomOrderNumber] NVARCHAR(50) DEFAULT '',
+  [CurrencyId] INT DEFAULT -1, [ExchangeRate] DECIMAL(18,4) DEFAULT 0.0, [WebPortalUserId] INT DEFAULT -1,
+  [PortId] INT DEFAULT -1, [ShipmentTypeId] INT DEFAULT -1, [ImportedFromFile] BIT DEFAULT 0,
+  [ImportFileName] NVARCHAR(MAX) DEFAULT '', [LoadPortId] INT DEFAULT -1, [ShippingCompanyId] INT DEFAULT -1,
+  [VesselId] INT DEFAULT -1, [Voyage] NVARCHAR(50) DEFAULT '', [GardeLinConnectionId] INT DEFAULT 0,
+  [BookingRefNo] NVARCHAR(50) DEFAULT '', [InspectionDate] DATETIME DEFAULT '20991231',
+  [OrderInspected] BIT DEFAULT 0, [ContainerTypeId] INT DEFAULT -1,
+  [ContainerReleaseNo] NVARCHAR(50) DEFAULT '', [CutOff] DATETIME DEFAULT '20991231',
+  [DocumentCutOff] DATETIME DEFAULT '20991231', [TemperatureSetting] DECIMAL(18,4) DEFAULT 0.0,
+  [VentSetting] INT DEFAULT 0, [HumiditySetting] DECIMAL(18,4) DEFAULT 0.0,
+  [WaybillNumber] NVARCHAR(50) DEFAULT '', [PaymentMethodId] INT DEFAULT -1,
+  [FeederShipmentBookingRefNo] NVARCHAR(50) DEFAULT '', [FeederShipmentShippingCompany] NVARCHAR(50) DEFAULT '',
+  [FeederShipmentVesselName] NVARCHAR(50) DEFAULT '', [FeederShipmentVoyage] NVARCHAR(50) DEFAULT '',
+  [TraderId] INT DEFAULT -1, [NotificationEnabled] BIT DEFAULT 0, [NotificationText] NVARCHAR(400) DEFAULT '',
+  [ContainerDepot] NVARCHAR(50) DEFAULT '', [OnlyShowOrderProducts] BIT DEFAULT 0, [CutsComplete] BIT DEFAULT 0,
+  [WholesComplete] BIT DEFAULT 0, [AppUserID] INT DEFAULT 0, [OrderVersionDate] DATETIME DEFAULT GETDATE(),
+  [OrderVersionReason] NVARCHAR(200) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[OrderVersionLine] (
+  [OrderVersionLineID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [LineNumber] NVARCHAR(10) DEFAULT '',
+  [OrderVersionID] INT DEFAULT 0, [OrderID] INT DEFAULT -1, [ProductID] INT DEFAULT -1,
+  [Quantity] DECIMAL(18,4) DEFAULT 0.0, [OrderUnitTypeID] INT DEFAULT -1,
+  [PricePerUnit] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [Amount] DECIMAL(18,4) DEFAULT 0.0, [DespatchId] INT DEFAULT -1, [GSTApplicable] BIT DEFAULT 0,
+  [IndicativePricePerUnit] DECIMAL(18,4) DEFAULT 0.0, [SupplierId] INT DEFAULT -1,
+  [PackDate] DATETIME DEFAULT '20991231', [RequestLineId] INT DEFAULT 0, [SubCustomerId] INT DEFAULT -1,
+  [OrderedProductOrderLineId] INT DEFAULT -1, [IsOrderedProduct] BIT DEFAULT 0,
+  [Comments] NVARCHAR(100) DEFAULT '', [FacilityId] INT DEFAULT -1, [AppUserID] INT DEFAULT 0,
+  [OrderVersionDate] DATETIME DEFAULT GETDATE(), [OrderVersionReasonId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[OrderVersionReason] (
+  [OrderVersionReasonId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [OrderVersionReasonCode] NVARCHAR(10) DEFAULT '', [OrderVersionReasonDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Pack] (
+  [PackID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackNumber] NVARCHAR(MAX) DEFAULT '',
+  [PackedOnDate] DATETIME DEFAULT '20991231', [BestBeforeDate] DATETIME DEFAULT '20991231',
+  [PackStatusID] INT DEFAULT 0, [ProductID] INT DEFAULT -1, [PackJobID] INT DEFAULT -1,
+  [PlantingID] INT DEFAULT -1, [PalletID] INT DEFAULT -1, [PackedOrderLineID] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [ReasonForLossID] INT DEFAULT -1,
+  [WriteOffValue] DECIMAL(18,4) DEFAULT 0.0, [Reprint] BIT DEFAULT 0, [Contract] BIT DEFAULT 0,
+  [FacilityId] INT DEFAULT -1, [Weight] DECIMAL(18,4) DEFAULT 0.0, [BatchId] INT DEFAULT -1,
+  [ReworkRunId] INT DEFAULT -1, [PackrunQcLotId] INT DEFAULT -1, [DisplayUntilDate] DATETIME DEFAULT '20991231',
+  [ExternalPackNumber] NVARCHAR(20) DEFAULT '', [PickerId] INT DEFAULT -1, [PayrollExported] BIT DEFAULT 0,
+  [FieldPackQualityId] INT DEFAULT -1, [PickRateId] INT DEFAULT -1, [HarvestDate] DATETIME DEFAULT '20991231',
+  [TempPalletId] INT DEFAULT 0, [SequenceNumber] INT DEFAULT 0, [PrintingStationAreaId] INT DEFAULT -1,
+  [PaymentPoolId] INT DEFAULT -1, [PoolManuallyAssigned] BIT DEFAULT 0, [FairTrade] BIT DEFAULT 0,
+  [PaymentAccountId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[PackagingLocation] (
+  [PackagingLocationId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackagingLocationCode] NVARCHAR(50) DEFAULT '',
+  [PackagingLocationDescription] NVARCHAR(100) DEFAULT '', [FacilityId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackagingMaterial] (
+  [PackagingMaterialId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackagingMaterialCode] NVARCHAR(20) DEFAULT '',
+  [PackagingMaterialDescription] NVARCHAR(50) DEFAULT '', [PackagingMaterialSupplierId] INT DEFAULT -1,
+  [CostPerItem] DECIMAL(18,4) DEFAULT 0.0, [ThresholdQty] DECIMAL(18,4) DEFAULT 0.0,
+  [DeductDecimalQty] BIT DEFAULT 0, [PalletMaterial] BIT DEFAULT 0, [TrackInventory] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [InvoiceChargeRate] DECIMAL(18,4) DEFAULT 0.0,
+  [GSTApplicable] BIT DEFAULT 0, [ReusableInventory] BIT DEFAULT 0, [HireageItem] BIT DEFAULT 0,
+  [ExcludeFromSummaries] BIT DEFAULT 0, [PackagingMaterialTypeId] INT DEFAULT -1,
+  [ProposedRate] DECIMAL(18,4) DEFAULT 0.0, [IncludeInStockTakeReport] BIT DEFAULT 1,
+  [AccountingCode] NVARCHAR(100) DEFAULT '', [AccountingDescription] NVARCHAR(100) DEFAULT '',
+  [AccountingTaxType] NVARCHAR(20) DEFAULT '', [BatchTracking] BIT DEFAULT 0, [LocationTracking] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[PackagingMaterialInventory] (
+  [PackagingMaterialInventoryId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [FacilityId] INT DEFAULT -1,
+  [PackagingMaterialId] INT DEFAULT -1, [AvailableStock] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [InUse] DECIMAL(18,4) DEFAULT 0.0,
+  [BatchNumber] NVARCHAR(50) DEFAULT '', [PackagingLocationId] INT DEFAULT -1, [ReturnToLocation] BIT DEFAULT 0,
+  [InventoryUsed] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[PackagingMaterialReceipt] (
+  [PackagingMaterialReceiptId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ReceiptNumber] NVARCHAR(15) DEFAULT '',
+  [PackagingMaterialSupplierId] INT DEFAULT -1, [FacilityId] INT DEFAULT -1,
+  [ReceiptedDate] DATETIME DEFAULT '20991231', [PoNumber] NVARCHAR(15) DEFAULT '',
+  [Comment] NVARCHAR(MAX) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [PackagingPurchaseOrderId] INT DEFAULT -1, [PackagingMaterialReceiptStatusId] INT DEFAULT 2
+)
+GO
+CREATE TABLE [dbo].[PackagingMaterialReceiptMaterial] (
+  [PackagingMaterialReceiptMaterialId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PackagingMaterialReceiptId] INT DEFAULT 0, [PackagingMaterialId] INT DEFAULT -1,
+  [Quantity] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [Rate] DECIMAL(18,4) DEFAULT 0.0, [BatchNumber] NVARCHAR(50) DEFAULT '', [PackagingLocationId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[PackagingMaterialReceiptStatus] (
+  [PackagingMaterialReceiptStatusId] INT NOT NULL PRIMARY KEY,
+  [PackagingMaterialReceiptStatusDescription] NVARCHAR(MAX) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackagingMaterialSet] (
+  [PackagingMaterialSetId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PackagingMaterialSetCode] NVARCHAR(50) DEFAULT '', [PackagingMaterialSetDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackagingMaterialSetMaterial] (
+  [PackagingMaterialSetMaterialId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PackagingMaterialSetId] INT DEFAULT 0, [PackagingMaterialId] INT DEFAULT 0,
+  [Quantity] DECIMAL(18,4) DEFAULT 0.0, [QuantityPerPallet] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackagingMaterialSupplier] (
+  [PackagingMaterialSupplierId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PackagingMaterialSupplierCode] NVARCHAR(10) DEFAULT '',
+  [PackagingMaterialSupplierDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackagingMaterialToPackagingMaterialSupplier] (
+  [PackagingMaterialToPackagingMaterialSupplierId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PackagingMaterialId] INT DEFAULT -1, [PackagingMaterialSupplierId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackagingMaterialToPackagingTag] (
+  [PackagingMaterialToPackagingTagId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PackagingMaterialId] INT DEFAULT -1, [IdentifyingTagId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackagingMaterialTransaction] (
+  [PackagingMaterialTransactionId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PackagingPurchaseOrderId] INT DEFAULT -1, [PackagingMaterialReceiptId] INT DEFAULT 0,
+  [AppUserId] INT DEFAULT -1, [FacilityId] INT DEFAULT -1, [TransactionDate] DATETIME DEFAULT '20991231',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackagingMaterialType] (
+  [PackagingMaterialTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PackagingMaterialTypeCode] NVARCHAR(20) DEFAULT '',
+  [PackagingMaterialTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackagingPurchaseOrders] (
+  [PackagingPurchaseOrderId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PPONumber] NVARCHAR(20) DEFAULT '',
+  [PackagingPurchaseOrderCode] NVARCHAR(20) DEFAULT '',
+  [PackagingPurchaseOrderDescription] NVARCHAR(50) DEFAULT '', [PurchaseOrderNumber] NVARCHAR(20) DEFAULT '',
+  [CurrencyId] INT DEFAULT -1, [ExchangeRate] DECIMAL(18,4) DEFAULT 0.0,
+  [InvoiceNumber] NVARCHAR(20) DEFAULT '', [InvoiceDate] DATETIME DEFAULT '20991231',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [PackagingMaterialSupplierId] INT DEFAULT 0, [Exported] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[PackagingPurchaseOrdersToPackagingMaterial] (
+  [PackagingPurchaseOrdersToPackagingMaterialId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PackagingPurchaseOrderId] INT DEFAULT -1, [PackagingMaterialId] INT DEFAULT -1,
+  [PackagingMaterialSupplierId] INT DEFAULT -1, [Quantity] INT DEFAULT 0, [Rate] DECIMAL(18,4) DEFAULT 0.0,
+  [Remaining] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [GstApplicable] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[Packer] (
+  [PackerId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackerCode] NVARCHAR(50) DEFAULT '',
+  [PackerDescription] NVARCHAR(50) DEFAULT '', [PackerPackingCode] NVARCHAR(3) DEFAULT '',
+  [NextUniquePackNumber] INT DEFAULT 0, [NextUniquePalletNumber] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [BatchCreationRuleId] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[PackingAttribute] (
+  [PackingAttributeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackingAttributeCode] NVARCHAR(20) DEFAULT '',
+  [PackingAttributeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackingMode] (
+  [PackingModeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackingModeCode] NVARCHAR(20) DEFAULT '',
+  [PackingModeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackJob] (
+  [PackJobID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackrunID] INT DEFAULT -1, [ProductID] INT DEFAULT -1,
+  [OrderLineID] INT DEFAULT -1, [PackedOnDate] DATETIME DEFAULT '20991231',
+  [BestBeforeDate] DATETIME DEFAULT '20991231', [TargetCrates] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [SortOrder] INT DEFAULT 0, [LabelTypeID] INT DEFAULT -1,
+  [CustomLabelText] NVARCHAR(200) DEFAULT '', [ShowBrand] BIT DEFAULT 0, [ShowSize] BIT DEFAULT 0,
+  [ShowGrower] BIT DEFAULT 0, [ShowGrade] BIT DEFAULT 0, [ShowPackType] BIT DEFAULT 0,
+  [ShowColour] BIT DEFAULT 0, [EarlyColoured] BIT DEFAULT 0, [ExportShowWeightOnCountLabel] BIT DEFAULT 0,
+  [Reprint] BIT DEFAULT 0, [DisplayUntilDate] DATETIME DEFAULT '20991231', [GraderId] INT DEFAULT -1,
+  [HarvestDate] DATETIME DEFAULT '20991231', [ICANumber] NVARCHAR(50) DEFAULT '',
+  [PalletiseModeId] INT DEFAULT -1, [PalletId] INT DEFAULT -1, [PalletTypeId] INT DEFAULT -1,
+  [RequiredPallets] INT DEFAULT 0, [ContinuousPacking] BIT DEFAULT 0, [CustomerGroupId] INT DEFAULT -1,
+  [Paused] BIT DEFAULT 0, [PackjobColour] INT DEFAULT 0, [UnitsPerPallet] INT DEFAULT 0,
+  [PalletIndicatorId] INT DEFAULT -1, [PrintPalletCards] BIT DEFAULT 0, [PrintPackLabels] BIT DEFAULT 0,
+  [PalletCardFormatId] INT DEFAULT -1, [MarketId] INT DEFAULT -1, [PrintInnerLabels] BIT DEFAULT 0,
+  [InnerLabelQuantity] INT DEFAULT 0, [SecondaryLabelTypeId] INT DEFAULT -1,
+  [PalletisationPalletId] INT DEFAULT -1, [ProposedInventoryGenerated] BIT DEFAULT 0,
+  [DistancePerBin] DECIMAL(18,4) DEFAULT 0.0, [Weight] DECIMAL(18,4) DEFAULT 0.0,
+  [PromptForPackQuantity] BIT DEFAULT 0, [PromptForPalletType] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[PackJobPalletIndicator] (
+  [PackJobPalletIndicatorId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackJobID] INT DEFAULT -1,
+  [PalletIndicatorId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackJobToGraderDrop] (
+  [PackJobToGraderDropID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackJobID] INT DEFAULT 0,
+  [GraderDropID] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackJobToPrintingStationArea] (
+  [PackJobToPrintingStationAreaId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PrintingStationAreaId] INT DEFAULT 0, [PackJobId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackoutReportFormat] (
+  [PackoutReportFormatId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PackoutReportFormatCode] NVARCHAR(50) DEFAULT '', [PackoutReportFormatDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackoutReportText] (
+  [PackoutReportTextId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ReportText] NVARCHAR(50) DEFAULT '',
+  [PackedOnFrom] DATETIME DEFAULT '20991231', [PackedOnTo] DATETIME DEFAULT '20991231',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Packrun] (
+  [PackrunId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PlantingId] INT DEFAULT -1, [BatchId] INT DEFAULT -1,
+  [FacilityId] INT DEFAULT -1, [PackrunCode] NVARCHAR(MAX) DEFAULT '', [Comments] NVARCHAR(MAX) DEFAULT '',
+  [StartDateTime] DATETIME DEFAULT '20991231', [EndDateTime] DATETIME DEFAULT '20991231',
+  [GraderCode] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [Inweight] DECIMAL(18,4) DEFAULT 0.0, [LostKgs] DECIMAL(18,4) DEFAULT 0.0, [PackrunGroupID] INT DEFAULT -1,
+  [PackrunTypeID] INT DEFAULT -1, [ProductOwnerID] INT DEFAULT -1, [PackrunStatusID] INT DEFAULT -1,
+  [PaymentRunID] INT DEFAULT -1, [LastUpdated] DATETIME, [FruitTipped] INT DEFAULT 0, [Invoiced] BIT DEFAULT 0,
+  [Active] BIT DEFAULT 1, [CustomerGroupId] INT DEFAULT -1, [RegradePackrunId] INT DEFAULT 0,
+  [PackrunChargeTypeId] INT DEFAULT -1, [OrderId] INT DEFAULT -1, [IsMultiBatch] BIT DEFAULT 0,
+  [TippedWeightFromProduct] BIT DEFAULT 0, [ApprovedForWebPortal] BIT DEFAULT 0,
+  [TippedSummaryExportedToGardeLin] BIT DEFAULT 0, [HarvestDate] DATETIME DEFAULT '20991231',
+  [TippedQuantity] INT DEFAULT 0, [ValidateHarvestDate] BIT DEFAULT 0, [PickDays] INT DEFAULT 0,
+  [MarketId] INT DEFAULT -1, [InwardsStartDate] DATETIME DEFAULT '20991231',
+  [InwardsEndDate] DATETIME DEFAULT '20991231', [ProductionPlanId] INT DEFAULT -1,
+  [OnlyTipAllocatedPallets] BIT DEFAULT 0, [AllowMixedVarietyPrepackRetip] BIT DEFAULT 0,
+  [ProductionArea] NVARCHAR(50) DEFAULT '', [ReworkReportTitle] NVARCHAR(50) DEFAULT '',
+  [Instructions] NVARCHAR(MAX) DEFAULT '', [EdiSent] BIT DEFAULT 0, [ReworkPackrunTemplateId] INT DEFAULT -1,
+  [FairTrade] BIT DEFAULT 0, [PackingAttributeId] INT DEFAULT -1,
+  [LastPackagingCalculationDate] DATETIME DEFAULT '20991231', [PaymentRequired] BIT DEFAULT 0,
+  [PackrunPaymentTypeId] INT DEFAULT -1, [PlantingSeasonId] INT DEFAULT -1,
+  [PackoutReportComments] NVARCHAR(MAX) DEFAULT '', [SupervisorAppUserId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[PackrunChargeType] (
+  [PackrunChargeTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PackrunChargeTypeDescription] NVARCHAR(50) DEFAULT '', [ThroughputTypeId] INT DEFAULT -1,
+  [ChargeBasisId] INT DEFAULT 0, [Throughput] BIT DEFAULT 0, [Packaging] BIT DEFAULT 0,
+  [ChargeValue] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [UnitOfMeasureId] INT DEFAULT 0, [PackrunChargeTypeCode] NVARCHAR(10) DEFAULT '',
+  [PackrunProcessingTypeId] INT DEFAULT -1, [IncludeOverpackKgs] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[PackrunCodeFormat] (
+  [PackrunCodeFormatId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackrunCodeFormatCode] NVARCHAR(50) DEFAULT '',
+  [PackrunCodeFormatDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackrunCreationFrequency] (
+  [PackrunCreationFrequencyId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PackrunCreationFrequencyDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackrunDowntime] (
+  [PackrunDowntimeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackrunId] INT DEFAULT -1,
+  [DowntimeReasonId] INT DEFAULT 0, [Duration] INT DEFAULT 0, [Comments] NVARCHAR(MAX) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackrunGroup] (
+  [PackrunGroupID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackrunGroupDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackrunGroupProductRate] (
+  [PackrunGroupProductRateID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackrunGroupID] INT DEFAULT -1,
+  [PaymentRunID] INT DEFAULT 0, [ProductID] INT DEFAULT -1, [Rate] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackrunInstructions] (
+  [PackrunInstructionsId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PackrunInstructionsCode] NVARCHAR(50) DEFAULT '', [Instructions] NVARCHAR(MAX) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackrunInvoicePackagingLine] (
+  [PackrunInvoicePackagingLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PackrunInvoicePeriodId] INT DEFAULT 0, [PackrunId] INT DEFAULT -1, [ProductId] INT DEFAULT -1,
+  [Quantity] DECIMAL(18,4) DEFAULT 0.0, [Rate] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [PackagingMaterialId] INT DEFAULT -1,
+  [PackagingMaterialSetId] INT DEFAULT -1, [HandlingUnitId] INT DEFAULT -1, [PalletTypeId] INT DEFAULT -1,
+  [PackQuantity] DECIMAL(18,4) DEFAULT 0.0, [Weight] DECIMAL(18,4) DEFAULT 0.0
+)
+GO
+CREATE TABLE [dbo].[PackrunInvoicePeriod] (
+  [PackrunInvoicePeriodId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PeriodNumber] NVARCHAR(50) DEFAULT '',
+  [StartDate] DATETIME DEFAULT GETDATE(), [EndDate] DATETIME DEFAULT '20991231',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [InvoiceDate] DATETIME DEFAULT '20991231', [Processed] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[PackrunInvoiceThroughputLine] (
+  [PackrunInvoiceThroughputLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PackrunInvoicePeriodId] INT DEFAULT 0, [PackrunId] INT DEFAULT -1, [ProductId] INT DEFAULT -1,
+  [UnitOfMeasureId] INT DEFAULT 0, [Quantity] DECIMAL(18,4) DEFAULT 0.0, [Rate] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [PackrunChargeTypeId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[PackrunInvoiceThroughputLineComponent] (
+  [PackrunInvoiceThroughputLineComponentId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PackrunInvoiceThroughputLineId] INT DEFAULT 0, [ThroughputComponentId] INT DEFAULT 0,
+  [ChargeRate] DECIMAL(18,4) DEFAULT 0.0, [CostRate] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackrunLabourUnit] (
+  [PackrunLabourUnitId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [LabourRoleId] INT DEFAULT 0,
+  [LabourUnits] DECIMAL(18,4) DEFAULT 0.0, [Rate] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [PackrunId] INT DEFAULT -1, [Quantity] DECIMAL(18,4) DEFAULT 0.0
+)
+GO
+CREATE TABLE [dbo].[PackrunOperationalCost] (
+  [PackrunOperationalCostId] INT NOT NULL PRIMARY KEY, [PackrunId] INT DEFAULT -1,
+  [SundryCostTypeId] INT DEFAULT -1, [Quantity] DECIMAL(18,4) DEFAULT 0.0, [Rate] DECIMAL(18,4) DEFAULT 0.0,
+  [GstApplicable] BIT DEFAULT 0, [VendorId] INT DEFAULT -1, [Exported] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackrunPackaging] (
+  [PackrunPackagingId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackagingMaterialId] INT DEFAULT -1,
+  [PackagingMaterialInventoryId] INT DEFAULT -1, [PackagingLocationId] INT DEFAULT -1, [Qty] INT DEFAULT 0,
+  [Exported] BIT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [PackrunId] INT DEFAULT -1, [Committed] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[PackrunPackagingMaterialUsage] (
+  [PackrunPackagingMaterialUsageId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackrunId] INT DEFAULT -1,
+  [PackagingMaterialId] INT DEFAULT 0, [QuantityUsed] DECIMAL(18,4) DEFAULT 0.0,
+  [CostPerUnit] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackrunPaymentType] (
+  [PackrunPaymentTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PackrunPaymentTypeCode] NVARCHAR(10) DEFAULT '', [PackrunPaymentTypeDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackrunProcessingType] (
+  [PackrunProcessingTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PackrunProcessingTypeCode] NVARCHAR(50) DEFAULT '',
+  [PackrunProcessingTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackrunProductRate] (
+  [PackrunProductRateID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackrunID] INT DEFAULT -1,
+  [PaymentRunID] INT DEFAULT 0, [ProductID] INT DEFAULT -1, [Rate] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackrunQCLot] (
+  [PackrunQCLotId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackrunId] INT DEFAULT -1,
+  [LotNumber] NVARCHAR(10) DEFAULT '', [StartDateTime] DATETIME DEFAULT '20991231',
+  [EndDateTime] DATETIME DEFAULT '20991231', [SampleSize] INT DEFAULT 0, [Active] BIT DEFAULT 1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackrunQCLotMarket] (
+  [PackrunQCLotMarketId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackrunQCLotId] INT DEFAULT 0,
+  [MarketId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackrunScaleRecord] (
+  [PackrunScaleRecordId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackrunId] INT DEFAULT -1,
+  [Time] DATETIME DEFAULT '20991231', [Weight] DECIMAL(18,4) DEFAULT 0.0, [EstBins] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackrunStatus] (
+  [PackrunStatusID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackrunStatusDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackrunSummary] (
+  [PackrunSummaryId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackrunID] INT DEFAULT -1,
+  [ProductID] INT DEFAULT -1, [Quantity] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [Weight] DECIMAL(18,4) DEFAULT 0.0, [TCEs] INT DEFAULT 0, [ExportedToGardeLin] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[PackrunToGrader] (
+  [PackrunToGraderId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackrunId] INT DEFAULT -1,
+  [GraderId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackrunToPackrunChargeType] (
+  [PackrunToPackrunChargeTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackrunId] INT DEFAULT -1,
+  [PackrunChargeTypeId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackrunTransferRate] (
+  [PackrunTransferRateID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackrunID] INT DEFAULT -1,
+  [ProductID] INT DEFAULT -1, [Rate] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackrunType] (
+  [PackrunTypeID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackrunTypeDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackrunTypeProduct] (
+  [PackrunTypeProductId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackrunTypeId] INT DEFAULT -1,
+  [ProductTypeId] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackStatus] (
+  [PackStatusID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackStatusDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackToSubProduct] (
+  [PackToSubProductId] INT NOT NULL PRIMARY KEY, [PackId] INT DEFAULT -1, [ProductId] INT DEFAULT -1,
+  [SubCustomerId] INT DEFAULT -1, [Quantity] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PackType] (
+  [PackTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackTypeCode] NVARCHAR(10) DEFAULT '',
+  [PackTypeDescription] NVARCHAR(MAX) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [SsccType] NVARCHAR(2) DEFAULT '', [PackagingMaterialSetId] INT DEFAULT -1,
+  [DontFilterForHarvesting] BIT DEFAULT 0, [SortOrder] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[Pallet] (
+  [PalletId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PalletNumber] NVARCHAR(MAX) DEFAULT '',
+  [PalletStatusId] INT DEFAULT -1, [PalletTypeId] INT DEFAULT -1, [InwardsReceiptId] INT DEFAULT -1,
+  [TippedPackrunId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [SortOrder] INT DEFAULT 0, [FacilityId] INT DEFAULT -1, [FullPalletNumber] NVARCHAR(50) DEFAULT '',
+  [ProductId] INT DEFAULT -1, [AllowMixedMaterial] BIT DEFAULT 0, [MixedMaterial] BIT DEFAULT 0,
+  [LocationRoomId] INT DEFAULT -1, [LocationRowId] INT DEFAULT -1, [LocationColumn] INT DEFAULT 0,
+  [SourcePalletId] INT DEFAULT -1, [PartPallet] BIT DEFAULT 0, [HarvestEventId] INT DEFAULT -1,
+  [AllocatedPackrunId] INT DEFAULT -1, [StorageTypeId] INT DEFAULT -1, [PickTypeId] INT DEFAULT -1,
+  [AlternatePalletNumber] NVARCHAR(50) DEFAULT '', [ExportedOverApi] BIT DEFAULT 0,
+  [LocationColumnId] INT DEFAULT -1, [LocationHeightId] INT DEFAULT -1, [LocationRoomAreaId] INT DEFAULT -1,
+  [ExternalPalletNumber] NVARCHAR(50) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[PalletCardFormat] (
+  [PalletCardFormatId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PalletCardFormatCode] NVARCHAR(20) DEFAULT '',
+  [PalletCardFormatDescription] NVARCHAR(50) DEFAULT '', [LayoutDefinition] NVARCHAR(MAX) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [PalletCardTypeId] INT DEFAULT -1, [UseCustomReport] BIT DEFAULT 0,
+  [LabelPrefix] NVARCHAR(10) DEFAULT '', [PalletCardLogo] VARBINARY(MAX),
+  [CustomPalletCardReportFormatId] INT DEFAULT -1, [Origin] NVARCHAR(10) DEFAULT '',
+  [UseFixedLabel] BIT DEFAULT 0, [FixedLabelTemplateId] INT DEFAULT -1, [ShowMixedSize] BIT DEFAULT 0,
+  [ShowCountWithSize] BIT DEFAULT 0, [ShowMarketer] BIT DEFAULT 0, [IncludePackhouseAddress] BIT DEFAULT 0,
+  [PackhouseAddress] NVARCHAR(MAX) DEFAULT '', [ReplaceInspectionText] BIT DEFAULT 0,
+  [InspectionText] NVARCHAR(MAX) DEFAULT '', [ShowHandlingUnit] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[PalletCardType] (
+  [PalletCardTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PalletCardTypeCode] NVARCHAR(15) DEFAULT '',
+  [PalletCardTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PalletIndicator] (
+  [PalletIndicatorId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PalletIndicatorCode] NVARCHAR(20) DEFAULT '',
+  [PalletIndicatorDescription] NVARCHAR(50) DEFAULT '', [PalletIndicatorTypeId] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PalletIndicatorType] (
+  [PalletIndicatorTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PalletIndicatorTypeCode] NVARCHAR(20) DEFAULT '', [PalletIndicatorTypeDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [SentFromMarketer] BIT DEFAULT 0, [IncludeInPalletLists] BIT DEFAULT 0,
+  [Receipt] BIT DEFAULT 0, [AllowOnOrders] BIT DEFAULT 0, [Packing] BIT DEFAULT 0, [ShowInTipped] BIT DEFAULT 0,
+  [ShowInPacked] BIT DEFAULT 0, [InventoryReport] BIT DEFAULT 0, [PalletHold] BIT DEFAULT 0,
+  [IncludeInEDISOH] BIT DEFAULT 0, [IncludeInSalesBoard] BIT DEFAULT 0, [HoldTipToPackrun] BIT DEFAULT 0,
+  [HoldAllocateToPackrun] BIT DEFAULT 0, [HoldWriteOff] BIT DEFAULT 0, [HoldAddPacks] BIT DEFAULT 0,
+  [HoldRemovePacks] BIT DEFAULT 0, [HoldAllocateToDespatch] BIT DEFAULT 0, [HoldDespatch] BIT DEFAULT 0,
+  [HoldLocate] BIT DEFAULT 0, [HoldRework] BIT DEFAULT 0, [HoldReassignPacks] BIT DEFAULT 0,
+  [HoldPalletAttributes] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[PalletiseMode] (
+  [PalletiseModeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PalletiseModeCode] NVARCHAR(20) DEFAULT '',
+  [PalletiseModeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PalletLine] (
+  [PalletLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PalletId] INT DEFAULT -1, [ProductId] INT DEFAULT -1,
+  [BatchId] INT DEFAULT -1, [PackJobId] INT DEFAULT -1, [PackrunQcLotId] INT DEFAULT -1,
+  [PickerId] INT DEFAULT -1, [PickRateId] INT DEFAULT -1, [FieldPackQualityId] INT DEFAULT -1,
+  [PackDate] DATETIME DEFAULT '20991231', [DisplayUntilDate] DATETIME DEFAULT '20991231',
+  [BestBeforeDate] DATETIME DEFAULT '20991231', [HarvestDate] DATETIME DEFAULT '20991231',
+  [Quantity] DECIMAL(18,4) DEFAULT 0.0, [Weight] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [FairTrade] BIT DEFAULT 0, [SupplierInwardsReceiptId] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[PalletLineStoredCost] (
+  [PalletLineStoredCostId] BIGINT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PalletLineId] INT DEFAULT -1,
+  [CharacteristicParentId] INT DEFAULT 0, [Quantity] DECIMAL(18,4) DEFAULT 0.0,
+  [Rate] DECIMAL(18,4) DEFAULT 0.0, [UniqueParentId] INT DEFAULT 0, [SundryCostTypeId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [DespatchProductSummaryId] BIGINT DEFAULT -1,
+  [GstApplicable] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[PalletMarket] (
+  [PalletMarketId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PalletId] INT DEFAULT -1, [MarketId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [UserDefined] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[PalletStatus] (
+  [PalletStatusID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PalletStatusDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PalletTemperature] (
+  [PalletTemperatureId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PalletId] INT DEFAULT -1,
+  [TemperatureTypeId] INT DEFAULT 0, [TemperatureValues] DECIMAL(18,4) DEFAULT 0.0,
+  [TemperatureDate] DATETIME DEFAULT '20991231', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PalletToPalletIndicator] (
+  [PalletToPalletIndicatorId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PalletId] INT DEFAULT -1,
+  [PalletIndicatorId] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PalletTreatment] (
+  [PalletTreatmentId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PalletTreatmentTypeId] INT DEFAULT 0,
+  [PalletId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [TreatmentStartDate] DATETIME DEFAULT '20991231', [Reference] NVARCHAR(50) DEFAULT '',
+  [TreatmentEndDate] DATETIME DEFAULT '20991231'
+)
+GO
+CREATE TABLE [dbo].[PalletTreatmentType] (
+  [PalletTreatmentTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PalletTreatmentTypeCode] NVARCHAR(50) DEFAULT '', [PalletTreatmentTypeDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PalletType] (
+  [PalletTypeID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PalletTypeCode] NVARCHAR(10) DEFAULT '',
+  [PalletTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [ChargeRate] DECIMAL(18,4) DEFAULT 0.0, [IsBinPalletType] BIT DEFAULT 0,
+  [TareWeight] DECIMAL(18,4) DEFAULT 0.0, [PalletsPerLocationColumn] DECIMAL(18,4) DEFAULT 1.0,
+  [EmptyContainerTypeId] INT DEFAULT -1, [PackagingMaterialId] INT DEFAULT -1,
+  [HireEquipmentCode] NVARCHAR(40) DEFAULT '', [FreightEquipmentCode] NVARCHAR(50) DEFAULT '',
+  [TemperatureSetId] INT DEFAULT -1, [SkipRollup] BIT DEFAULT 0, [GlCode] NVARCHAR(100) DEFAULT '',
+  [HireEquipmentRef] NVARCHAR(40) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[PaymentAccount] (
+  [PaymentAccountId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentAccountCode] NVARCHAR(50) DEFAULT '',
+  [PaymentAccountDescription] NVARCHAR(100) DEFAULT '', [PaymentGroupId] INT DEFAULT -1,
+  [IncludeInwardsReceipts] BIT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PaymentAccountOperationalCost] (
+  [PaymentAccountOperationalCostId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentAccountId] INT DEFAULT -1,
+  [SundryCostTypeId] INT DEFAULT -1, [Quantity] DECIMAL(18,4) DEFAULT 0.0, [Rate] DECIMAL(18,4) DEFAULT 0.0,
+  [GstApplicable] BIT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PaymentAccountPayment] (
+  [PaymentAccountPaymentId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentRunId] INT DEFAULT -1,
+  [PaymentDate] DATETIME DEFAULT GETDATE(), [PaymentTypeId] INT DEFAULT -1, [PaymentGroupId] INT DEFAULT -1,
+  [PaymentStatusId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [FilterSupplierId] INT DEFAULT 0, [FilterPlantingSeasonId] INT DEFAULT 0, [FilterProduceId] INT DEFAULT 0,
+  [FilterVarietyId] INT DEFAULT 0, [FilterSubVarietyId] INT DEFAULT 0,
+  [FilterReceiptedDateFrom] DATETIME DEFAULT '20991231', [FilterReceiptedDateTo] DATETIME DEFAULT '20991231',
+  [IsInternal] BIT DEFAULT 0, [IsSnapshot] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[PaymentAccountPaymentLine] (
+  [PaymentAccountPaymentLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PaymentAccountPaymentId] INT DEFAULT -1, [InwardsReceiptId] INT DEFAULT -1, [BatchId] INT DEFAULT -1,
+  [ActualRateToPay] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [PaymentAccountId] INT DEFAULT -1, [AmountToPay] DECIMAL(18,4) DEFAULT 0.0, [PlantingId] INT DEFAULT -1,
+  [SupplierId] INT DEFAULT -1, [FreightChargeTypeId] INT DEFAULT -1, [PickTypeId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[PaymentAccountSubsidy] (
+  [PaymentAccountSubsidyId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SubsidyId] INT DEFAULT -1,
+  [PaymentAccountId] INT DEFAULT -1, [Amount] DECIMAL(18,4) DEFAULT 0.0, [Comment] NVARCHAR(200) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [SupplierId] INT DEFAULT -1, [SupplierModuleId] INT DEFAULT -1,
+  [PlantingId] INT DEFAULT -1, [SubsidyParentId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[PaymentGroup] (
+  [PaymentGroupId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentGroupCode] NVARCHAR(50) DEFAULT '',
+  [PaymentGroupDescription] NVARCHAR(100) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [Comment] NVARCHAR(MAX) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[PaymentInvoice] (
+  [PaymentInvoiceId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentPoolId] INT DEFAULT -1,
+  [SupplierId] INT DEFAULT -1, [InvoiceNumber] NVARCHAR(50) DEFAULT '',
+  [InvoiceDate] DATETIME DEFAULT '20991231', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [SupplierModuleId] INT DEFAULT -1, [PackrunId] INT DEFAULT -1, [Exported] BIT DEFAULT 0,
+  [AdditionalNote] NVARCHAR(MAX) DEFAULT '', [Emailed] BIT DEFAULT 0, [ExportedToBanking] BIT DEFAULT 0,
+  [ExportedFile] NVARCHAR(50) DEFAULT '', [ExportedTime] NVARCHAR(50) DEFAULT '',
+  [PaymentAccountPaymentId] INT DEFAULT -1, [PaymentAccountId] INT DEFAULT -1,
+  [PaymentAdviceEmailed] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[PaymentInvoiceCostLine] (
+  [PaymentInvoiceCostLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentInvoiceId] INT DEFAULT 0,
+  [CostTypeId] INT DEFAULT -1, [VarietyId] INT DEFAULT -1, [GradeId] INT DEFAULT -1,
+  [HandlingUnitId] INT DEFAULT -1, [FruitPerPack] INT DEFAULT 0, [Rate] DECIMAL(18,4) DEFAULT 0.0,
+  [Quantity] DECIMAL(18,4) DEFAULT 0.0, [Total] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [PaymentPoolCostId] INT DEFAULT -1,
+  [PaymentPoolHandlingUnitCostId] INT DEFAULT -1, [ProductId] INT DEFAULT -1,
+  [PaymentPoolSundryCostTypeId] INT DEFAULT -1, [SundryCostTypeId] INT DEFAULT -1, [GstApplicable] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[PaymentInvoiceFormat] (
+  [PaymentInvoiceFormatId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PaymentInvoiceFormatDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PaymentInvoiceLine] (
+  [PaymentInvoiceLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentInvoiceId] INT DEFAULT 0,
+  [VarietyId] INT DEFAULT -1, [GradeId] INT DEFAULT -1, [HandlingUnitId] INT DEFAULT -1,
+  [FruitPerPack] INT DEFAULT 0, [Rate] DECIMAL(18,4) DEFAULT 0.0, [Quantity] DECIMAL(18,4) DEFAULT 0.0,
+  [Total] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [ProductId] INT DEFAULT -1, [InwardsReceiptId] INT DEFAULT -1, [BatchId] INT DEFAULT -1,
+  [TotalUnits] DECIMAL(18,4) DEFAULT 0.0, [PlantingId] INT DEFAULT -1, [NetPerTce] DECIMAL(18,4) DEFAULT 0.0,
+  [SalesTotal] DECIMAL(18,4) DEFAULT 0.0, [SalesActual] DECIMAL(18,4) DEFAULT 0.0,
+  [PaidToDate] DECIMAL(18,4) DEFAULT 0.0, [PaymentDue] DECIMAL(18,4) DEFAULT 0.0,
+  [AvailableToPay] DECIMAL(18,4) DEFAULT 0.0, [FreightChargeTypeId] INT DEFAULT -1,
+  [SoldTce] DECIMAL(18,4) DEFAULT 0.0, [PickTypeId] INT DEFAULT -1, [ReceivedTce] DECIMAL(18,4) DEFAULT 0.0,
+  [SoldUnits] DECIMAL(18,4) DEFAULT 0.0, [GrossSales] DECIMAL(18,4) DEFAULT 0.0,
+  [SoldWeight] DECIMAL(18,4) DEFAULT 0.0, [ReceivedWeight] DECIMAL(18,4) DEFAULT 0.0,
+  [DespatchId] INT DEFAULT -1, [HarvestDate] DATETIME DEFAULT '20991231',
+  [PackedDate] DATETIME DEFAULT '20991231', [GrossLessDespatchCosts] DECIMAL(18,4) DEFAULT 0.0,
+  [OverridePaymentInvoiceLineId] INT DEFAULT -1, [SoldUnitsUnrounded] DECIMAL(18,4) DEFAULT 0.0,
+  [SoldTceUnrounded] DECIMAL(18,4) DEFAULT 0.0, [SoldWeightUnrounded] DECIMAL(18,4) DEFAULT 0.0,
+  [SubsidyAmount] DECIMAL(18,4) DEFAULT 0.0, [SubsidyId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[PaymentLevel] (
+  [PaymentLevelId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentLevelCode] NVARCHAR(20) DEFAULT '',
+  [PaymentLevelDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PaymentMethod] (
+  [PaymentMethodID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentMethodDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PaymentPool] (
+  [PaymentPoolId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentPoolCode] NVARCHAR(10) DEFAULT '',
+  [PaymentPoolDescription] NVARCHAR(50) DEFAULT '', [PaymentRunId] INT DEFAULT -1,
+  [PaymentPoolColour] INT DEFAULT 0, [PoolByGrowingRegion] BIT DEFAULT 0, [PoolByVariety] BIT DEFAULT 0,
+  [PoolByGrade] BIT DEFAULT 0, [PoolByHandlingUnit] BIT DEFAULT 0, [PoolByProductSize] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [Processed] BIT DEFAULT 0, [PaymentLevelId] INT DEFAULT 0,
+  [PoolByProductGroup] BIT DEFAULT 0, [GatherSubmissionByDateRange] BIT DEFAULT 0,
+  [InvoiceByProduct] BIT DEFAULT 0, [ShowCostDetailOnInvoice] BIT DEFAULT 0, [OnlineBankingCodeId] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[PaymentPoolBrand] (
+  [PaymentPoolBrandId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentPoolId] INT DEFAULT -1,
+  [BrandID] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PaymentPoolCost] (
+  [PaymentPoolCostId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentPoolId] INT DEFAULT -1,
+  [CostTypeId] INT DEFAULT -1, [Rate] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [ShowOnInvoice] BIT DEFAULT 0, [GSTApplicable] BIT DEFAULT 0, [SortOrder] INT DEFAULT 0,
+  [SupplierId] INT DEFAULT -1, [ProductId] INT DEFAULT -1, [NonPooledCost] BIT DEFAULT 0,
+  [PaymentPoolCostModeId] INT DEFAULT 1
+)
+GO
+CREATE TABLE [dbo].[PaymentPoolCostMode] (
+  [PaymentPoolCostModeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PaymentPoolCostModeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PaymentPoolCustomer] (
+  [PaymentPoolCustomerId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentPoolId] INT DEFAULT -1,
+  [CustomerID] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PaymentPoolGrade] (
+  [PaymentPoolGradeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentPoolId] INT DEFAULT -1,
+  [GradeId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PaymentPoolGrowingRegion] (
+  [PaymentPoolGrowingRegionId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentPoolId] INT DEFAULT 0,
+  [GrowingRegionId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PaymentPoolHandlingUnitCost] (
+  [PaymentPoolHandlingUnitCostId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentPoolId] INT DEFAULT -1,
+  [HandlingUnitId] INT DEFAULT -1, [CostTypeId] INT DEFAULT -1, [Rate] DECIMAL(18,4) DEFAULT 0.0,
+  [ShowOnInvoice] BIT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231', [GSTApplicable] BIT DEFAULT 0,
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [SortOrder] INT DEFAULT 0, [NonPooledCost] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[PaymentPoolOperationalCost] (
+  [PaymentPoolOperationalCostId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentPoolId] INT DEFAULT -1,
+  [SundryCostTypeId] INT DEFAULT -1, [Rate] DECIMAL(18,4) DEFAULT 0.0, [GstApplicable] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PaymentPoolPivotOption] (
+  [PaymentPoolPivotOptionId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PaymentPoolPivotOptionDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PaymentPoolProductSize] (
+  [PaymentPoolProductSizeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentPoolId] INT DEFAULT -1,
+  [ProductSizeId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PaymentPoolSundryCostType] (
+  [PaymentPoolSundryCostTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentPoolId] INT DEFAULT -1,
+  [SundryCostTypeId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [ShowOnInvoice] BIT DEFAULT 0, [GSTApplicable] BIT DEFAULT 0, [SortOrder] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[PaymentPoolSupplier] (
+  [PaymentPoolSupplierId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentPoolId] INT DEFAULT 0,
+  [SupplierId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PaymentPoolSupplierCostLine] (
+  [PaymentPoolSupplierCostLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentPoolId] INT DEFAULT -1,
+  [CostTypeId] INT DEFAULT -1, [VarietyId] INT DEFAULT -1, [SupplierId] INT DEFAULT -1,
+  [GradeId] INT DEFAULT -1, [HandlingUnitId] INT DEFAULT -1, [FruitPerPack] INT DEFAULT 0,
+  [Rate] DECIMAL(18,4) DEFAULT 0.0, [Quantity] DECIMAL(18,4) DEFAULT 0.0, [Total] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PaymentPoolSupplierPaymentLine] (
+  [PaymentPoolSupplierPaymentLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentPoolId] INT DEFAULT -1,
+  [VarietyId] INT DEFAULT -1, [SupplierId] INT DEFAULT -1, [GradeId] INT DEFAULT -1,
+  [HandlingUnitId] INT DEFAULT -1, [FruitPerPack] INT DEFAULT 0, [Rate] DECIMAL(18,4) DEFAULT 0.0,
+  [Quantity] DECIMAL(18,4) DEFAULT 0.0, [Total] DECIMAL(18,4) DEFAULT 0.0, [ProductId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [PackrunId] INT DEFAULT -1, [PlantingId] INT DEFAULT -1,
+  [PackrunPaymentTypeId] INT DEFAULT -1, [Level] NVARCHAR(10) DEFAULT '', [PalletTypeId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[PaymentPoolToPaymentPoolPivotOption] (
+  [PaymentPoolToPaymentPoolPivotOptionId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PaymentPoolId] INT DEFAULT -1, [PaymentPoolPivotOptionId] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [Enabled] BIT DEFAULT 0, [SortOrder] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[PaymentPoolVariety] (
+  [PaymentPoolVarietyId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentPoolId] INT DEFAULT 0,
+  [VarietyId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PaymentRun] (
+  [PaymentRunID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentRunNumber] NVARCHAR(8) DEFAULT '',
+  [Comment] NVARCHAR(MAX) DEFAULT '', [StartDate] DATETIME DEFAULT GETDATE(),
+  [EndDate] DATETIME DEFAULT '20991231', [PaymentRunStatusID] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [BctiCoverLetterPath] NVARCHAR(MAX) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[PaymentRunClosingBalance] (
+  [PaymentRunClosingBalanceID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentRunID] INT DEFAULT 0,
+  [ProductID] INT DEFAULT -1, [ClosingBalance] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [ValuePerPack] DECIMAL(18,4) DEFAULT 0.0
+)
+GO
+CREATE TABLE [dbo].[PaymentRunInternalSales] (
+  [PaymentRunInternalSalesID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentRunID] INT DEFAULT 0,
+  [ProductID] INT DEFAULT -1, [InternalSalesBalance] INT DEFAULT 0, [ValuePerPack] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PaymentRunProductGroupDetails] (
+  [PaymentRunProductGroupDetailsID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentRunID] INT DEFAULT 0,
+  [ProductGroupID] INT DEFAULT -1, [SalesModifier] FLOAT DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [OOTFreight] DECIMAL(18,4) DEFAULT 0.0, [CalcValuePerUnit] DECIMAL(18,4) DEFAULT 0.0,
+  [OOTFrieghtRate] DECIMAL(18,4) DEFAULT 0.0
+)
+GO
+CREATE TABLE [dbo].[PaymentRunStatus] (
+  [PaymentRunStatusID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PaymentRunStatusDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PaymentStatus] (
+  [PaymentStatusId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentStatusCode] NVARCHAR(50) DEFAULT '',
+  [PaymentStatusDescription] NVARCHAR(100) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PaymentTerms] (
+  [PaymentTermsId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentTermsCode] NVARCHAR(10) DEFAULT '',
+  [PaymentTermsText] NVARCHAR(MAX) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [NumberOfDays] INT DEFAULT 0, [FromEndOfMonth] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[PaymentType] (
+  [PaymentTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PaymentTypeCode] NVARCHAR(50) DEFAULT '',
+  [PaymentTypeDescription] NVARCHAR(100) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PayrollExportFormat] (
+  [PayrollExportFormatId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PayrollExportFormatCode] NVARCHAR(20) DEFAULT '', [PayrollExportFormatDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PayrollSeason] (
+  [PayrollSeasonId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PayrollSeasonCode] NVARCHAR(2) DEFAULT '',
+  [PayrollSeasonStartDate] DATETIME DEFAULT '20991231', [PayrollSeasonEndDate] DATETIME DEFAULT '20991231',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PendingPurchaseOrderLines] (
+  [PendingPurchaseOrderLinesId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [LineNumber] INT DEFAULT 0,
+  [ProductCode] NVARCHAR(100) DEFAULT '', [Price] DECIMAL(18,4) DEFAULT 0.0, [Quantity] INT DEFAULT 0,
+  [Processed] BIT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL, [OrderId] INT DEFAULT -1,
+  [Version] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[Picker] (
+  [PickerId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PickerCode] NVARCHAR(50) DEFAULT '',
+  [FirstName] NVARCHAR(50) DEFAULT '', [LastName] NVARCHAR(50) DEFAULT '', [PayrollCode] NVARCHAR(4) DEFAULT '',
+  [MachineryCode] NVARCHAR(50) DEFAULT '', [Contractor] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [LastFieldPackNumber] INT DEFAULT 0, [Disabled] BIT DEFAULT 0,
+  [PayrollSeasonId] INT DEFAULT -1, [PickerGroupId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[PickerGroup] (
+  [PickerGroupId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PickerGroupCode] NVARCHAR(20) DEFAULT '',
+  [PickerGroupDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PickGang] (
+  [PickGangId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PickGangCode] NVARCHAR(20) DEFAULT '',
+  [PickGangDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PickingMethod] (
+  [PickingMethodId] INT NOT NULL PRIMARY KEY, [PickingMethodCode] NVARCHAR(MAX) DEFAULT '',
+  [PickingMethodDescription] NVARCHAR(MAX) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PickRate] (
+  [PickRateId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PickRateCode] NVARCHAR(50) DEFAULT '',
+  [PickRateDescription] NVARCHAR(50) DEFAULT '', [PayrollCode] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PickType] (
+  [PickTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PickTypeCode] NVARCHAR(10) DEFAULT '',
+  [PickTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Planting] (
+  [PlantingId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SupplierModuleId] INT DEFAULT -1,
+  [ProduceId] INT DEFAULT -1, [VarietyId] INT DEFAULT -1, [PlantingCode] NVARCHAR(50) DEFAULT '',
+  [PlantedDate] DATETIME DEFAULT '20991231', [EndDate] DATETIME DEFAULT '20991231',
+  [AreaPlanted] DECIMAL(18,4) DEFAULT 0.0, [EstimatedYield] DECIMAL(18,4) DEFAULT 0.0,
+  [Comments] NVARCHAR(MAX) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [NumberOfPlants] INT DEFAULT 0, [Hpin] NVARCHAR(50) DEFAULT '', [GrowingMethodId] INT DEFAULT -1,
+  [SeedBatchId] INT DEFAULT -1, [PlantingTableId] INT DEFAULT -1, [SubVarietyId] INT DEFAULT -1,
+  [CertifiedSMUTFree] BIT DEFAULT 0, [SMUTCertNumber] NVARCHAR(50) DEFAULT '', [PlantingStatusId] INT DEFAULT 1,
+  [PutOutBy] NVARCHAR(MAX) DEFAULT '', [SeasonId] INT DEFAULT -1, [PlantsWasted] INT DEFAULT 0,
+  [PlantsRemaining] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[PlantingMarket] (
+  [PlantingMarketId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PlantingId] INT DEFAULT -1,
+  [MarketId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PlantingStatus] (
+  [PlantingStatusId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PlantingStatusDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PlantingTable] (
+  [PlantingTableId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PlantingTableCode] NVARCHAR(20) DEFAULT '',
+  [SupplierModuleId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Port] (
+  [PortId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PortCode] NVARCHAR(50) DEFAULT '',
+  [PortDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [DefaultFacilityId] INT DEFAULT -1, [RegionId] INT DEFAULT -1, [ArrivalWeeks] INT DEFAULT 0,
+  [ExternalPortCode] NVARCHAR(50) DEFAULT '', [MarketId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[PortalInventoryFormat] (
+  [PortalInventoryFormatId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PortalInventoryFormatDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PricingPeriodType] (
+  [PricingPeriodTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PricingPeriodTypeCode] NVARCHAR(50) DEFAULT '',
+  [PricingPeriodTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Printer] (
+  [PrinterId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PrinterCode] NVARCHAR(10) DEFAULT '',
+  [PrinterDescription] NVARCHAR(50) DEFAULT '', [NetworkShare] NVARCHAR(500) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [SpecifyPrintTray] BIT DEFAULT 0,
+  [PrinterTray] NVARCHAR(20) DEFAULT '', [PrinterTrayKind] INT DEFAULT 0, [IsCloudPrinter] BIT DEFAULT 0,
+  [CloudPrinterId] INT DEFAULT 0, [PrinterTypeId] INT DEFAULT 0, [EvdaniaId] NVARCHAR(5) DEFAULT '',
+  [IpAddress] NVARCHAR(20) DEFAULT '', [Port] INT DEFAULT 0, [FacilityId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[PrinterLabelTypeMap] (
+  [PrinterLabelTypeMapID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [LabelTypeID] INT DEFAULT -1,
+  [Printer] NVARCHAR(500) DEFAULT '', [Workstation] NVARCHAR(100) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PrinterPalletCardFormatMap] (
+  [PrinterPalletCardFormatMapId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PalletCardFormatId] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [PrinterId] INT DEFAULT -1, [AppUserId] INT DEFAULT -1, [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PrinterType] (
+  [PrinterTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PrinterTypeCode] NVARCHAR(20) DEFAULT '',
+  [PrinterTypeDescription] NVARCHAR(20) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PrintingAreaCustomDisplayMode] (
+  [PrintingAreaCustomDisplayModeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PrintingAreaCustomDisplayModeCode] NVARCHAR(10) DEFAULT '',
+  [PrintingAreaCustomDisplayModeDescription] NVARCHAR(50) DEFAULT '', [AllowMultipleQuantities] BIT DEFAULT 0,
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [DeletedDate] DATETIME DEFAULT '20991231',
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PrintingAreaCustomDisplayModeMapping] (
+  [PrintingAreaCustomDisplayModeMappingId] INT NOT NULL PRIMARY KEY,
+  [PrintingAreaCustomDisplayModeId] INT DEFAULT -1,
+  [PrintingAreaCustomDisplayModeMappingFieldNameId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PrintingAreaCustomDisplayModeMappingFieldName] (
+  [PrintingAreaCustomDisplayModeMappingFieldNameId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [FieldName] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PrintingAreaDisplayMode] (
+  [PrintingAreaDisplayModeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PrintingAreaDisplayModeCode] NVARCHAR(20) DEFAULT '',
+  [PrintingAreaDisplayModeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PrintingAreaTileSize] (
+  [PrintingAreaTileSizeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PrintingAreaTileSizeCode] NVARCHAR(MAX) DEFAULT '',
+  [PrintingAreaTileSizeDescription] NVARCHAR(MAX) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PrintingStation] (
+  [PrintingStationID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PrintingStationName] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [GraderId] INT DEFAULT -1, [PcPrintingStation] BIT DEFAULT 0,
+  [PrintingStationOrder] NVARCHAR(3) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[PrintingStationArea] (
+  [PrintingStationAreaId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PringtingStationId] INT DEFAULT -1,
+  [BackColour] INT DEFAULT 0, [RowIndex] INT DEFAULT 0, [ColumnIndex] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [PrintingAreaDisplayModeId] INT DEFAULT 0, [PrinterId] INT DEFAULT -1,
+  [PrintingStationAreaName] NVARCHAR(20) DEFAULT '', [SecondaryPrinterId] INT DEFAULT -1,
+  [FirstQuantity] INT DEFAULT 0, [SecondQuantity] INT DEFAULT 0, [ListenOnComPort] BIT DEFAULT 0,
+  [TileSizeId] INT DEFAULT 0, [OutletNumber] INT DEFAULT 0, [PrintingAreaCustomDisplayModeId] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[ProcessParentType] (
+  [ProcessParentTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProcessParentTypeCode] NVARCHAR(50) DEFAULT '',
+  [ProcessParentTypeDescription] NVARCHAR(100) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProcessQueue] (
+  [ProcessQueueId] BIGINT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ParentTypeId] INT DEFAULT 0,
+  [ProcessTypeId] INT DEFAULT 0, [ProcessStatusId] INT DEFAULT 0, [ParentId] BIGINT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProcessStatus] (
+  [ProcessStatusId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProcessStatusCode] NVARCHAR(50) DEFAULT '',
+  [ProcessStatusDescription] NVARCHAR(100) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProcessType] (
+  [ProcessTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProcessTypeCode] NVARCHAR(50) DEFAULT '',
+  [ProcessTypeDescription] NVARCHAR(100) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Produce] (
+  [ProduceId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProduceCode] NVARCHAR(10) DEFAULT '',
+  [ProduceDescription] NVARCHAR(MAX) DEFAULT '', [ProduceImage] VARBINARY(MAX),
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [ValidateOnBinTip] BIT DEFAULT 0, [LabelCode] NVARCHAR(2) DEFAULT '',
+  [OverpackApplies] BIT DEFAULT 0, [SupplyUnits] NVARCHAR(50) DEFAULT '', [ChargeOOT] BIT DEFAULT 0,
+  [PaymentMethodID] INT DEFAULT -1, [PrintInwardsLabels] BIT DEFAULT 0, [RequiresInwardsWeights] BIT DEFAULT 0,
+  [ProduceColour] INT DEFAULT 0, [ApplySalesModifier] BIT DEFAULT 0, [ScientificName] NVARCHAR(50) DEFAULT '',
+  [WeightFromTipping] BIT DEFAULT 0, [GroupByProductColour] BIT DEFAULT 0, [AllowReceiveByTCE] BIT DEFAULT 0,
+  [OnlyFillByWeightHandlingUnits] BIT DEFAULT 0, [RecordNetWeight] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[Product] (
+  [ProductId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [VarietyId] INT DEFAULT -1, [GradeId] INT DEFAULT -1,
+  [ProduceId] INT DEFAULT -1, [HandlingUnitId] INT DEFAULT -1, [PackTypeId] INT DEFAULT -1,
+  [ProductSizeId] INT DEFAULT -1, [PickingMethodId] INT DEFAULT -1, [ProductColourId] INT DEFAULT -1,
+  [ProductCode] NVARCHAR(50) DEFAULT '', [ProductDescription] NVARCHAR(100) DEFAULT '',
+  [FruitPerPack] INT DEFAULT 0, [Weight] DECIMAL(18,4) DEFAULT 0.0, [InwardsProduct] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [LogisticsProductMapping] INT DEFAULT 0, [LabelTypeID] INT DEFAULT -1,
+  [BestBeforeDays] INT DEFAULT 0, [ExternalProductCode] NVARCHAR(MAX) DEFAULT '',
+  [ExternalProductBarCode] NVARCHAR(50) DEFAULT '', [LabelProductText] NVARCHAR(100) DEFAULT '',
+  [BrandID] INT DEFAULT -1, [OrderUnitTypeID] INT DEFAULT -1, [ShowBrand] BIT DEFAULT 0,
+  [ShowPackType] BIT DEFAULT 0, [ShowGrower] BIT DEFAULT 0, [ShowSize] BIT DEFAULT 0, [ShowGrade] BIT DEFAULT 0,
+  [CustomLabelText] NVARCHAR(200) DEFAULT '', [ShowColour] BIT DEFAULT 0, [ProductGroupID] INT DEFAULT -1,
+  [ReportingUnitID] INT DEFAULT 0, [OrderSizeID] INT DEFAULT -1, [LargeText] NVARCHAR(10) DEFAULT '',
+  [VegFedLevy] DECIMAL(18,4) DEFAULT 0.0, [VegFedPayable] BIT DEFAULT 0,
+  [ExportLabelCode] NVARCHAR(2) DEFAULT '', [ShowInStockTake] BIT DEFAULT 0, [StockTakeGroupID] INT DEFAULT 0,
+  [ProductOf] NVARCHAR(100) DEFAULT '', [ProductFreightCodeID] INT DEFAULT -1, [NoPackingAllowed] BIT DEFAULT 0,
+  [OrderProduct] BIT DEFAULT 0, [TCE] DECIMAL(18,4) DEFAULT 0.0, [DowngradeProductId] INT DEFAULT -1,
+  [ProductImage] VARBINARY(MAX), [DefaultSalesPrice] DECIMAL(18,4) DEFAULT 0.0, [GSTApplicable] BIT DEFAULT 0,
+  [DisplayUntilDays] INT DEFAULT 0, [AccountingBranchId] INT DEFAULT -1, [OrderVarietyId] INT DEFAULT -1,
+  [SendToGardeLinAsKg] BIT DEFAULT 0, [GrowingMethodId] INT DEFAULT -1,
+  [OverpackWeight] DECIMAL(18,4) DEFAULT 0.0, [SecondaryLabelTypeId] INT DEFAULT -1,
+  [PalletCardFormatId] INT DEFAULT -1, [ProductRelationTypeId] INT DEFAULT 0,
+  [AccountingSubBranchId] INT DEFAULT -1, [EdiReportingUnitId] INT DEFAULT -1, [ProgrammeId] INT DEFAULT -1,
+  [ExcludeFromPnL] BIT DEFAULT 0, [DefaultPurchasePrice] DECIMAL(18,4) DEFAULT 0.0,
+  [FruitLabelId] INT DEFAULT -1, [ItemBrandId] INT DEFAULT -1, [CountryOfOriginId] INT DEFAULT -1,
+  [UnitEquivilant] DECIMAL(18,4) DEFAULT 0.0, [PackingCost] DECIMAL(18,4) DEFAULT 0.0,
+  [NoReceivalsAllowed] BIT DEFAULT 0, [NoOrdersAllowed] BIT DEFAULT 0, [DefaultValue] DECIMAL(18,4) DEFAULT 0.0,
+  [DefaultOrderFacilityId] INT DEFAULT -1, [ProductGenerationId] INT DEFAULT -1,
+  [DefaultUnitOfMeasureId] INT DEFAULT 2
+)
+GO
+CREATE TABLE [dbo].[ProductBreakdown] (
+  [ProductBreakdownId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProductId] INT DEFAULT -1,
+  [SubProductId] INT DEFAULT -1, [Quantity] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductCodeAttribute] (
+  [ProductCodeAttributeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ProductCodeAttributeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductCodeAttributeToMask] (
+  [ProductCodeAttributeToMaskId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ProductCodeAttributeId] INT DEFAULT -1, [ProductCodeAttributeTypeId] INT DEFAULT -1,
+  [ProductCodeMaskId] INT DEFAULT 0, [Characters] NVARCHAR(20) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductCodeAttributeType] (
+  [ProductCodeAttributeTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ProductCodeAttributeTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductCodeFieldType] (
+  [ProductCodeFieldTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ProductCodeFieldTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductCodeMask] (
+  [ProductCodeMaskId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProductCodeMaskCode] NVARCHAR(20) DEFAULT '',
+  [ProductCodeMaskDescription] NVARCHAR(50) DEFAULT '', [ProductCodeProductTypeId] INT DEFAULT -1,
+  [ProductCodeFieldTypeId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductCodeProductType] (
+  [ProductCodeProductTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ProductCodeProductTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductColour] (
+  [ProductColourId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProduceId] INT DEFAULT -1,
+  [ProductColourCode] NVARCHAR(15) DEFAULT '', [ProductColourDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductExternalMapping] (
+  [ProductExternalMappingId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ExternalMappingCode] NVARCHAR(50) DEFAULT '', [ProductId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductFreightCode] (
+  [ProductFreightCodeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ProductFreightCodeCode] NVARCHAR(10) DEFAULT '', [ProductFreightCodeDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductGeneration] (
+  [ProductGenerationId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProductGenerationCode] NVARCHAR(50) DEFAULT '',
+  [ProductGenerationDescription] NVARCHAR(50) DEFAULT '', [SortOrder] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductGroup] (
+  [ProductGroupID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProductGroupCode] NVARCHAR(10) DEFAULT '',
+  [ProductGroupDescription] NVARCHAR(MAX) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [PaymentMethodID] INT DEFAULT -1, [InverseLookupFilter] BIT DEFAULT 0, [ExclusiveLookupFilter] BIT DEFAULT 0,
+  [GLCode] NVARCHAR(20) DEFAULT '', [GLDescription] NVARCHAR(50) DEFAULT '',
+  [CreditGLCode] NVARCHAR(20) DEFAULT '', [CreditGLDescription] NVARCHAR(50) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[ProductionPlan] (
+  [ProductionPlanId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProductionPlanNumber] NVARCHAR(8) DEFAULT '',
+  [PackingDate] DATETIME DEFAULT '20991231', [VarietyId] INT DEFAULT -1, [FacilityId] INT DEFAULT -1,
+  [ProduceId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231', [PackrunTypeId] INT DEFAULT -1,
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [ScheduleSortOrder] INT DEFAULT 0, [ValidateHarvestDate] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[ProductionPlanRequestLine] (
+  [ProductionPlanRequestLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProductionPlanId] INT DEFAULT 0,
+  [SupplierId] INT DEFAULT -1, [SupplierModuleId] INT DEFAULT -1, [PlantingId] INT DEFAULT -1,
+  [BatchId] INT DEFAULT -1, [ProductId] INT DEFAULT -1, [ProduceId] INT DEFAULT -1, [VarietyId] INT DEFAULT -1,
+  [GradeId] INT DEFAULT -1, [ProductSizeId] INT DEFAULT -1, [HandlingUnitId] INT DEFAULT -1,
+  [BrandId] INT DEFAULT -1, [RequestedQuantity] INT DEFAULT 0, [HarvestDate] DATETIME DEFAULT '20991231',
+  [DeletedDate] DATETIME DEFAULT '20991231', [PackDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductionPlanTemplate] (
+  [ProductionPlanTemplateId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ProductionPlanTemplateCode] NVARCHAR(20) DEFAULT '', [VarietyId] INT DEFAULT -1, [FacilityId] INT DEFAULT -1,
+  [ProduceId] INT DEFAULT -1, [PackrunTypeId] INT DEFAULT -1, [ValidateHarvestDate] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductionPlanTemplateLine] (
+  [ProductionPlanTemplateLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ProductionPlanTemplateId] INT DEFAULT 0, [ProductId] INT DEFAULT -1, [Quantity] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductionPlanTemplateToGrader] (
+  [ProductionPlanTemplateToGraderId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ProductionPlanTemplateId] INT DEFAULT 0, [GraderId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductionPlanToGrader] (
+  [ProductionPlanToGraderId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProductionPlanId] INT DEFAULT 0,
+  [GraderId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductionPlanToOrderLine] (
+  [ProductionPlanToOrderLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProductionPlanId] INT DEFAULT 0,
+  [OrderLineID] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [ProductId] INT DEFAULT -1, [RequestedQuantity] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[ProductIssue] (
+  [ProductIssueId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProductIssueNumber] NVARCHAR(50) DEFAULT '',
+  [SupplierId] INT DEFAULT -1, [SupplierModuleId] INT DEFAULT -1, [PlantingId] INT DEFAULT -1,
+  [IssueDate] DATETIME DEFAULT '20991231', [TargetHarvestDate] DATETIME DEFAULT '20991231',
+  [Comments] NVARCHAR(MAX) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [InwardsReceiptId] INT DEFAULT -1, [ProductIssueTypeId] INT DEFAULT 1
+)
+GO
+CREATE TABLE [dbo].[ProductIssueLine] (
+  [ProductIssueLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProductIssueId] INT DEFAULT -1,
+  [ProductId] INT DEFAULT -1, [Quantity] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [EstimatedQuantity] FLOAT DEFAULT 0.0, [SourcePlantingId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[ProductIssuePack] (
+  [ProductIssuePackId] INT NOT NULL PRIMARY KEY, [ProductIssuePalletId] INT DEFAULT -1,
+  [ProductIssueLineId] INT DEFAULT -1, [PackId] INT DEFAULT -1, [InwardsReceiptPackId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductIssuePallet] (
+  [ProductIssuePalletId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProductIssueId] INT DEFAULT 0,
+  [PalletId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductIssueType] (
+  [ProductIssueTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProductIssueTypeCode] NVARCHAR(50) DEFAULT '',
+  [ProductIssueTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductOwner] (
+  [ProductOwnerID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [EntityID] INT DEFAULT -1,
+  [ProductOwnerCode] NVARCHAR(10) DEFAULT '', [ProductOwnerDescription] NVARCHAR(50) DEFAULT '',
+  [PaymentMethodID] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductPricingDate] (
+  [ProductPricingDateId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ProductPricingDateCode] NVARCHAR(10) DEFAULT '', [ProductPricingDateDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductRecall] (
+  [ProductRecallId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProductIssueLineId] INT DEFAULT -1,
+  [InwardsReceiptId] INT DEFAULT -1, [FinalRecall] BIT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [ProductId] INT DEFAULT -1, [PalletTypeId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[ProductRelationType] (
+  [ProductRelationTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [Description] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductSize] (
+  [ProductSizeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProduceId] INT DEFAULT -1,
+  [ProductSizeCode] NVARCHAR(10) DEFAULT '', [ProductSizeDescription] NVARCHAR(MAX) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [MMCount] NVARCHAR(50) DEFAULT '', [MMCountMin] INT DEFAULT 0,
+  [MMCountMax] INT DEFAULT 0, [IncludeInTonnesPerHectareCalculation] BIT DEFAULT 0, [SortOrder] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[ProductStatus] (
+  [ProductStatusId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProductStatusCode] NVARCHAR(10) DEFAULT '',
+  [ProductStatusDescription] NVARCHAR(50) DEFAULT '', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductToCustomer] (
+  [ProductToCustomerId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProductId] INT DEFAULT -1,
+  [CustomerId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductToIdentifyingTag] (
+  [ProductToIdentifyingTagId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProductId] INT DEFAULT -1,
+  [IdentifyingTagId] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductToOrderProduct] (
+  [ProductToOrderProductId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProductId] INT DEFAULT -1,
+  [OrderProductId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductToPalletType] (
+  [ProductToPalletTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProductId] INT DEFAULT -1,
+  [PalletTypeId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [UnitsPerPallet] DECIMAL(18,4) DEFAULT 0.0, [NettWeight] DECIMAL(18,4) DEFAULT 0.0,
+  [GrossWeight] DECIMAL(18,4) DEFAULT 0.0, [PackagingMaterialSetId] INT DEFAULT -1,
+  [FacilitySpecificMaterialSet] BIT DEFAULT 0, [PalletSpace] DECIMAL(18,4) DEFAULT 0.0
+)
+GO
+CREATE TABLE [dbo].[ProductToPalletTypeFacilityToMaterialSet] (
+  [ProductToPalletTypeFacilityToMaterialSetId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ProductToPalletTypeId] INT DEFAULT 0, [FacilityId] INT DEFAULT -1, [PackagingMaterialSetId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProductToSubProduct] (
+  [ProductToSubProductId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProductId] INT DEFAULT -1,
+  [SubProductId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Programme] (
+  [ProgrammeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProgrammeCode] NVARCHAR(10) DEFAULT '',
+  [ProgrammeDescription] NVARCHAR(250) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [ProgrammeGroupId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[ProgrammeGroup] (
+  [ProgrammeGroupId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProgrammeGroupCode] NVARCHAR(20) DEFAULT '',
+  [ProgrammeGroupDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Promotion] (
+  [PromotionId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PromotionCode] NVARCHAR(20) DEFAULT '',
+  [PromotionDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ProrateChargeMethod] (
+  [ProrateChargeMethodId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ProrateChargeMethodCode] NVARCHAR(50) DEFAULT '', [ProrateChargeMethodDescription] NVARCHAR(100) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PurchaseOrder] (
+  [PurchaseOrderId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [InwardsReceiptId] INT DEFAULT -1,
+  [PurchaseOrderNumber] NVARCHAR(20) DEFAULT '', [InvoiceNumber] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [Exported] BIT DEFAULT 0, [Emailed] BIT DEFAULT 0,
+  [SetTotalPrice] BIT DEFAULT 0, [CurrencyId] INT DEFAULT -1, [ExchangeRate] DECIMAL(18,4) DEFAULT 0.0,
+  [ExportedFileName] NVARCHAR(50) DEFAULT '', [ExportedDateTime] DATETIME DEFAULT '20991231',
+  [InvoiceDate] DATETIME DEFAULT '20991231', [Priced] BIT DEFAULT 0, [Comment] NVARCHAR(MAX) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[PurchaseOrderGroup] (
+  [PurchaseOrderGroupId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PurchaseOrderPaymentGroupId] INT DEFAULT 0,
+  [PurchaseOrderGroupNumber] NVARCHAR(50) DEFAULT '', [Finalised] BIT DEFAULT 0, [Emailed] BIT DEFAULT 0,
+  [Exported] BIT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [SupplierId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[PurchaseOrderHandlingUnitSummary] (
+  [PurchaseOrderHandlingUnitSummaryId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PurchaseOrderId] INT DEFAULT 0,
+  [HandlingUnitId] INT DEFAULT -1, [Quantity] INT DEFAULT 0, [GstApplicable] BIT DEFAULT 0,
+  [ChargeRate] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PurchaseOrderImportFile] (
+  [PurchaseOrderImportFileId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PurchaseOrderNumber] NVARCHAR(20) DEFAULT '', [PurchaseOrderVersion] INT DEFAULT 0,
+  [FileName] NVARCHAR(100) DEFAULT '', [FileXML] NVARCHAR(MAX) DEFAULT '', [Processed] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [CustomerId] INT DEFAULT -1,
+  [PurchaseOrderDate] DATETIME DEFAULT '20991231', [PurchaseOrderRequiredDate] DATETIME DEFAULT '20991231',
+  [DownloadedDate] DATETIME DEFAULT '20991231', [VersionDate] DATETIME DEFAULT '20991231'
+)
+GO
+CREATE TABLE [dbo].[PurchaseOrderImportType] (
+  [PurchaseOrderImportTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [Description] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PurchaseOrderLine] (
+  [PurchaseOrderLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PurchaseOrderId] INT DEFAULT 0,
+  [ProductId] INT DEFAULT -1, [Price] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [GSTApplicable] BIT DEFAULT 0, [Quantity] DECIMAL(18,4) DEFAULT 0.0, [Grade] NVARCHAR(50) DEFAULT '',
+  [MasterPurchaseOrderPurchasedProductId] INT DEFAULT -1, [KGs] DECIMAL(18,4) DEFAULT 0.0,
+  [UnitOfMeasureId] INT DEFAULT 0, [UnitQuantity] DECIMAL(18,4) DEFAULT 0.0
+)
+GO
+CREATE TABLE [dbo].[PurchaseOrderPalletSummary] (
+  [PurchaseOrderPalletSummaryId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PurchaseOrderId] INT DEFAULT 0,
+  [PalletTypeId] INT DEFAULT -1, [Quantity] INT DEFAULT 0, [GstApplicable] BIT DEFAULT 0,
+  [ChargeRate] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[PurchaseOrderPaymentGroup] (
+  [PurchaseOrderPaymentGroupId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PurchaseOrderPaymentGroupNumber] NVARCHAR(50) DEFAULT '', [StartDate] DATETIME DEFAULT GETDATE(),
+  [EndDate] DATETIME DEFAULT '20991231', [InvoiceDate] DATETIME DEFAULT '20991231',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [IncludesUnapproved] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[PurchaseOrderSundryCost] (
+  [PurchaseOrderSundryCostId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PurchaseOrderId] INT DEFAULT 0,
+  [SundryCostTypeId] INT DEFAULT -1, [Quantity] DECIMAL(18,4) DEFAULT 0.0,
+  [PricePerUnit] DECIMAL(18,4) DEFAULT 0.0, [GstApplicable] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [VendorId] INT DEFAULT -1, [Comment] NVARCHAR(50) DEFAULT '',
+  [InvoiceNum] NVARCHAR(50) DEFAULT '', [InvoiceDate] DATETIME DEFAULT '20991231', [Paid] BIT DEFAULT 0,
+  [Reference] NVARCHAR(50) DEFAULT '', [VendorRate] DECIMAL(18,4) DEFAULT 0.0, [Exported] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[PurchaseOrderSundryCostProduct] (
+  [PurchaseOrderSundryCostProductId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PurchaseOrderSundryCostId] INT DEFAULT 0, [ProductId] INT DEFAULT -1, [Quantity] DECIMAL(18,4) DEFAULT 0.0,
+  [Rate] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ReasonForLoss] (
+  [ReasonForLossID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ReasonForLossCode] NVARCHAR(10) DEFAULT '',
+  [ReasonForLossDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [LossTypeID] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[Region] (
+  [RegionId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [RegionCode] NVARCHAR(50) DEFAULT '',
+  [RegionDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ReworkPackrunTemplate] (
+  [ReworkPackrunTemplateId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ReworkPackrunTemplateCode] NVARCHAR(10) DEFAULT '',
+  [ReworkPackrunTemplateDescription] NVARCHAR(50) DEFAULT '', [PackrunInstructionsTemplateId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [GrowingMethodId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[ReworkPackrunTemplateGrade] (
+  [ReworkPackrunTemplateGradeId] INT NOT NULL PRIMARY KEY, [ReworkPackrunTemplateId] INT DEFAULT -1,
+  [GradeId] INT DEFAULT -1, [IsInwards] BIT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ReworkPackrunTemplateHandlingUnit] (
+  [ReworkPackrunTemplateHandlingUnitId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ReworkPackrunTemplateId] INT DEFAULT 0, [HandlingUnitId] INT DEFAULT -1, [IsInwards] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ReworkPackrunTemplateOperationalCostTemplate] (
+  [ReworkPackrunTemplateOperationalCostTemplateId] INT NOT NULL PRIMARY KEY,
+  [ReworkPackrunTemplateId] INT DEFAULT -1, [OperationalCostTemplateId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ReworkPackrunTemplateProduce] (
+  [ReworkPackrunTemplateProduceId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ReworkPackrunTemplateId] INT DEFAULT 0, [ProduceId] INT DEFAULT -1, [IsInwards] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ReworkPackrunTemplateVariety] (
+  [ReworkPackrunTemplateVarietyId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ReworkPackrunTemplateId] INT DEFAULT 0, [VarietyId] INT DEFAULT -1, [IsInwards] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ReworkResult] (
+  [ReworkResultId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ReworkResultDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ReworkRun] (
+  [ReworkRunId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ReworkRunCode] NVARCHAR(50) DEFAULT '',
+  [StartDateTime] DATETIME DEFAULT '20991231', [EndDateTime] DATETIME DEFAULT '20991231',
+  [BatchId] INT DEFAULT -1, [FacilityId] INT DEFAULT -1, [Completed] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [CustomerGroupId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[ReworkRunLabourUnits] (
+  [ReworkRunLabourUnitsId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [LabourRoleId] INT DEFAULT 0,
+  [LabourUnits] DECIMAL(18,4) DEFAULT 0.0, [Rate] DECIMAL(18,4) DEFAULT 0.0, [ReworkRunId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ReworkRunPack] (
+  [ReworkRunPackId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ReworkRunId] INT DEFAULT -1,
+  [PackId] INT DEFAULT 0, [ReworkResultId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [ProductId] INT DEFAULT -1, [PalletId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[ReworkRunReportFormat] (
+  [ReworkRunReportFormatId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ReworkRunReportFormatCode] NVARCHAR(50) DEFAULT '',
+  [ReworkRunReportFormatDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[SalesBoardLayout] (
+  [SalesBoardLayoutId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SalesBoardLayoutCode] NVARCHAR(50) DEFAULT '',
+  [SalesBoardLayoutDescription] NVARCHAR(50) DEFAULT '', [SalesBoardLayoutString] NVARCHAR(MAX) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [SalesBoardLayoutFilterArgs] NVARCHAR(MAX) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[SalesInvoice] (
+  [SalesInvioceID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SalesInvoiceDate] DATETIME DEFAULT '20991231',
+  [DespatchID] INT DEFAULT -1, [AppUserID] INT DEFAULT -1, [Exported] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [ExportedFileName] NVARCHAR(50) DEFAULT '',
+  [ExportedDateTime] DATETIME DEFAULT '20991231'
+)
+GO
+CREATE TABLE [dbo].[SalesInvoiceFile] (
+  [SalesInvoiceFileId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [FileName] NVARCHAR(100) DEFAULT '',
+  [ImportDate] DATETIME DEFAULT '20991231', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [SalesInvoiceFileImportFormatId] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[SalesInvoiceFileImportFormat] (
+  [SalesInvoiceFileImportFormatId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [SalesInvoiceFileImportFormatCode] NVARCHAR(20) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[SalesInvoiceFileLine] (
+  [SalesInvoiceFileLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SalesInvoiceFileId] INT DEFAULT 0,
+  [OrderNumber] NVARCHAR(50) DEFAULT '', [ProductCode] NVARCHAR(50) DEFAULT '',
+  [CustomerProductCode] NVARCHAR(50) DEFAULT '', [InvoiceReference] NVARCHAR(50) DEFAULT '',
+  [InvoiceDate] DATETIME DEFAULT '20991231', [Quantity] DECIMAL(18,4) DEFAULT 0.0,
+  [Price] DECIMAL(18,4) DEFAULT 0.0, [Processed] BIT DEFAULT 0, [ErrorMessage] NVARCHAR(MAX) DEFAULT '',
+  [OrderLineId] INT DEFAULT -1, [HandlingUnitId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[SalesInvoiceFileProductMapping] (
+  [SalesInvoiceFileProductMappingId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProductId] INT DEFAULT -1,
+  [MappingCode] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [ImportFormat] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[SalesInvoiceHandlingUnitSummary] (
+  [SalesInvoiceHandlingUnitSummaryID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SalesInvoiceID] INT DEFAULT 0,
+  [HandlingUnitID] INT DEFAULT -1, [Quantity] INT DEFAULT 0, [ChargeRate] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[SalesInvoiceLine] (
+  [SalesInvoiceLineID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SalesInvoiceID] INT DEFAULT 0,
+  [ProductID] INT DEFAULT -1, [Quantity] DECIMAL(18,4) DEFAULT 0.0, [UnitPrice] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [OrderLineId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[SalesInvoiceLineBatchQuantities] (
+  [SalesInvoiceLineBatchQuantitiesId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [BatchId] INT DEFAULT -1,
+  [Quantity] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [SalesInvoiceLineId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[SalesInvoicePalletSummary] (
+  [SalesInvoicePalletSummaryID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SalesInvoiceID] INT DEFAULT 0,
+  [PalletTypeID] INT DEFAULT -1, [Quantity] INT DEFAULT 0, [ChargeRate] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[SalesModifier] (
+  [SalesModifierId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SalesModifierCode] NVARCHAR(10) DEFAULT '',
+  [SalesModifierDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ScaleRebate] (
+  [ScaleRebateId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ScaleRebateCode] NVARCHAR(20) DEFAULT '',
+  [ScaleRebateDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ScaleRebateGrades] (
+  [ScaleRebateGradesId] INT NOT NULL PRIMARY KEY, [ScaleRebateId] INT DEFAULT -1, [GradeId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ScaleRebateRates] (
+  [ScaleRebateRatesId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ScaleRebateId] INT DEFAULT 0,
+  [Rate] DECIMAL(18,4) DEFAULT 0.0, [Trays] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Season] (
+  [SeasonId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SeasonCode] NVARCHAR(20) DEFAULT '',
+  [Suffix] NVARCHAR(10) DEFAULT '', [StartDate] DATETIME DEFAULT GETDATE(),
+  [EndDate] DATETIME DEFAULT '20991231', [AlratraSeason] NVARCHAR(20) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [NextLotNumber] INT DEFAULT 1
+)
+GO
+CREATE TABLE [dbo].[SecurityGroup] (
+  [SecurityGroupId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SecurityGroupCode] NVARCHAR(20) DEFAULT '',
+  [SecurityGroupDescription] NVARCHAR(50) DEFAULT '', [Enabled] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [HidePriceInformationForOrders] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[SecurityGroupFunctionality] (
+  [SecurityGroupFunctionalityId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SecurityGroupId] INT DEFAULT -1,
+  [FunctionalityId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[SecurityGroupFunctionalityObject] (
+  [SecurityGroupFunctionalityObjectId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [SecurityGroupFunctionalityId] INT DEFAULT -1, [AttributeTypeId] INT DEFAULT -1, [ObjectId] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[SecurityStorage] (
+  [SecurityStorageId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SecurityStorageCode] NVARCHAR(50) DEFAULT '',
+  [SecurityStorageDescription] NVARCHAR(MAX) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[SeedBatch] (
+  [SeedBatchId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SeedBatchCode] NVARCHAR(50) DEFAULT '',
+  [SeedingDate] DATETIME DEFAULT '20991231', [SupplierId] INT DEFAULT -1, [VarietyId] INT DEFAULT -1,
+  [SubVarietyId] INT DEFAULT -1, [QuantitySeeded] INT DEFAULT 0, [PlantsLost] INT DEFAULT 0,
+  [QuantityPutOut] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [PackTypeId] INT DEFAULT -1, [SeedLotCode] NVARCHAR(50) DEFAULT '',
+  [GerminationDate] DATETIME DEFAULT '20991231', [PutOutBy] NVARCHAR(50) DEFAULT '',
+  [SupplierModuleId] INT DEFAULT -1, [PlantingTableId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[SeedBatchToPicker] (
+  [SeedBatchToPickerId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SeedBatchId] INT DEFAULT -1,
+  [PickerId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[SeedYields] (
+  [SeedYieldsId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SubVarietyId] INT DEFAULT -1,
+  [MultiplicationFactor] DECIMAL(18,4) DEFAULT 0.0, [IssueGenerationId] INT DEFAULT 0,
+  [RecallGenerationId] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ServiceInvoice] (
+  [ServiceInvoiceId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ServiceInvoiceNumber] NVARCHAR(20) DEFAULT '',
+  [InvoiceTypeId] INT DEFAULT -1, [ServiceInvoiceStatusId] INT DEFAULT -1,
+  [ServiceInvoiceTemplateId] INT DEFAULT -1, [Comment] NVARCHAR(MAX) DEFAULT '', [SupplierId] INT DEFAULT -1,
+  [ReferenceId] INT DEFAULT 0, [PaymentTermsId] INT DEFAULT -1,
+  [ServiceInvoiceDate] DATETIME DEFAULT '20991231', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL, [Exported] BIT DEFAULT 0,
+  [Emailed] BIT DEFAULT 0, [CurrencyId] INT DEFAULT -1, [ExchangeRate] DECIMAL(18,4) DEFAULT 0.0,
+  [ExportedFileName] NVARCHAR(50) DEFAULT '', [ExportedDateTime] DATETIME DEFAULT '20991231',
+  [CustomerId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[ServiceInvoiceLine] (
+  [ServiceInvoiceLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ServiceInvoiceId] INT DEFAULT -1,
+  [ServiceInvoiceServiceTypeId] INT DEFAULT -1, [Quantity] DECIMAL(18,4) DEFAULT 0.0,
+  [Description] NVARCHAR(100) DEFAULT '', [GstApplicable] BIT DEFAULT 0, [ChargeRate] DECIMAL(18,4) DEFAULT 0.0,
+  [CostRate] DECIMAL(18,4) DEFAULT 0.0, [Nett] DECIMAL(18,4) DEFAULT 0.0, [Gst] DECIMAL(18,4) DEFAULT 0.0,
+  [Total] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [ReferenceNumber] NVARCHAR(50) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[ServiceInvoiceServiceType] (
+  [ServiceInvoiceServiceTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ServiceInvoiceServiceTypeCode] NVARCHAR(10) DEFAULT '',
+  [ServiceInvoiceServiceTypeDescription] NVARCHAR(50) DEFAULT '', [DefaultChargeRate] DECIMAL(18,4) DEFAULT 0.0,
+  [DefaultCostRate] DECIMAL(18,4) DEFAULT 0.0, [ChargeMethodId] INT DEFAULT -1, [GstApplicable] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [UseDefaultTransportCost] BIT DEFAULT 0,
+  [MinimumKgs] DECIMAL(18,4) DEFAULT 0.0, [GLCode] NVARCHAR(50) DEFAULT '', [TaxType] NVARCHAR(50) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[ServiceInvoiceServiceTypeGrade] (
+  [ServiceInvoiceServiceTypeGradeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ServiceInvoiceServiceTypeId] INT DEFAULT -1, [GradeId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ServiceInvoiceServiceTypePackrunType] (
+  [ServiceInvoiceServiceTypePackrunTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [PackrunTypeId] INT DEFAULT -1, [ServiceInvoiceServiceTypeId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ServiceInvoiceServiceTypePoorQualityLine] (
+  [ServiceInvoiceServiceTypePoorQualityLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ServiceInvoiceServiceTypeid] INT DEFAULT -1, [MinimumPercentage] DECIMAL(18,4) DEFAULT 0.0,
+  [MaximumPercentage] DECIMAL(18,4) DEFAULT 0.0, [Rate] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ServiceInvoiceStatus] (
+  [ServiceInvoiceStatusId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ServiceInvoiceStatusCode] NVARCHAR(10) DEFAULT '', [ServiceInvoiceStatusDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ServiceInvoiceTemplate] (
+  [ServiceInvoiceTemplateId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ServiceInvoiceTemplateCode] NVARCHAR(10) DEFAULT '',
+  [ServiceInvoiceTemplateDescription] NVARCHAR(50) DEFAULT '', [PaymentTermsId] INT DEFAULT -1,
+  [Comment] NVARCHAR(MAX) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [ServiceInvoiceTypeId] INT DEFAULT -1, [ReportName] NVARCHAR(50) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[ServiceInvoiceTemplateDefault] (
+  [ServiceInvoiceTemplateDefaultId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SupplierId] INT DEFAULT -1,
+  [ServiceInvoiceTemplateId] INT DEFAULT -1, [ServiceInvoiceTypeId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [CustomerId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[ServiceInvoiceTemplateLine] (
+  [ServiceInvoiceTemplateLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ServiceInvoiceTemplateId] INT DEFAULT -1, [ChargeRate] DECIMAL(18,4) DEFAULT 0.0,
+  [CostRate] DECIMAL(18,4) DEFAULT 0.0, [ChargeMethodId] INT DEFAULT -1, [GstApplicable] BIT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [ServiceInvoiceServiceTypeId] INT DEFAULT -1,
+  [SelectedProductsOnly] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[ServiceInvoiceTemplateLineProduct] (
+  [ServiceInvoiceTemplateLineProductId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProductId] INT DEFAULT -1,
+  [ServiceInvoiceTemplateLineId] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ServiceInvoiceType] (
+  [ServiceInvoiceTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ServiceInvoiceTypeCode] NVARCHAR(10) DEFAULT '', [ServiceInvoiceTypeDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [InvoiceFooter] NVARCHAR(MAX) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[ShiftType] (
+  [ShiftTypeID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ShiftTypeCode] NVARCHAR(50) DEFAULT '',
+  [StartTime] DATETIME DEFAULT '20991231', [EndTime] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [DeletedDate] DATETIME DEFAULT '20991231',
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Shipment] (
+  [ShipmentId] INT NOT NULL PRIMARY KEY, [ShipmentNumber] NVARCHAR(MAX) DEFAULT '',
+  [ShipmentTypeId] INT DEFAULT -1, [ShippingCompanyId] INT DEFAULT -1, [VesselId] INT DEFAULT -1,
+  [LoadPortId] INT DEFAULT -1, [DestinationPortId] INT DEFAULT -1, [BookingRefNo] NVARCHAR(MAX) DEFAULT '',
+  [ContainerReleaseNo] NVARCHAR(MAX) DEFAULT '', [WaybillNumber] NVARCHAR(MAX) DEFAULT '',
+  [EstimatedDepartureDate] DATETIME, [EstimatedArrivalDate] DATETIME, [AvailableDate] DATETIME,
+  [Voyage] NVARCHAR(MAX) DEFAULT '', [GardeLinDispatchId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ShipmentType] (
+  [ShipmentTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ShipmentTypeDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [ShipmentTypeCode] NVARCHAR(50) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[ShippingCompany] (
+  [ShippingCompanyId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ShippingCompanyName] NVARCHAR(50) DEFAULT '',
+  [EDICode] NVARCHAR(20) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ShippingContainer] (
+  [ShippingContainerId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ShippingContainerNumber] NVARCHAR(50) DEFAULT '', [TemperatureSetting] DECIMAL(18,4) DEFAULT 0.0,
+  [VentSetting] DECIMAL(18,4) DEFAULT 0.0, [ContainerTypeId] INT DEFAULT -1,
+  [HumiditySetting] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [InwardsReceiptId] INT DEFAULT -1, [AvailableDate] DATETIME DEFAULT '20991231',
+  [UseShipmentAvailableDate] BIT DEFAULT 1
+)
+GO
+CREATE TABLE [dbo].[SohEdiExportFormat] (
+  [SohEdiExportFormatId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [EdiExportFormatCode] NVARCHAR(20) DEFAULT '',
+  [EdiExportFormatDescription] NVARCHAR(50) DEFAULT '', [ExportFolder] NVARCHAR(MAX) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [UseExternalProductCode] BIT DEFAULT 0, [SendBinsAsKgs] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[StockTakeGroup] (
+  [StockTakeGroupID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [StockTakeGroupName] NVARCHAR(50) DEFAULT '',
+  [StockTakeGroupPrefix] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[StorageType] (
+  [StorageTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [StorageTypeCode] NVARCHAR(10) DEFAULT '',
+  [StorageTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Subsidy] (
+  [SubsidyId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SubsidyCode] NVARCHAR(50) DEFAULT '',
+  [SubsidyDescription] NVARCHAR(100) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [SubsidyTypeId] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[SubsidyParent] (
+  [SubsidyParentId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SubsidyTypeId] INT DEFAULT -1,
+  [SubsidyId] INT DEFAULT -1, [ChildObjectId] INT DEFAULT 0, [Total] DECIMAL(18,4) DEFAULT 0.0,
+  [Comment] NVARCHAR(MAX) DEFAULT '', [ImportedFromFile] BIT DEFAULT 0, [FileName] NVARCHAR(MAX) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[SubsidyType] (
+  [SubsidyTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SubsidyTypeCode] NVARCHAR(50) DEFAULT '',
+  [SubsidyTypeDescription] NVARCHAR(100) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[SubVariety] (
+  [SubVarietyId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SubVarietyCode] NVARCHAR(20) DEFAULT '',
+  [SubVarietyDescription] NVARCHAR(MAX) DEFAULT '', [VarietyId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [SubVarietyGroupId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[SubVarietyGroup] (
+  [SubVarietyGroupId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SubVarietyGroupCode] NVARCHAR(50) DEFAULT '',
+  [SubVarietyGroupDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[SundryCostType] (
+  [SundryCostTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SundryCostTypeCode] NVARCHAR(50) DEFAULT '',
+  [SundryCostTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [AccountingDescription] NVARCHAR(50) DEFAULT '', [AccountingCode] NVARCHAR(20) DEFAULT '',
+  [AccountingTaxType] NVARCHAR(50) DEFAULT '', [ChargeMethodId] INT DEFAULT -1, [ProduceId] INT DEFAULT -1,
+  [GradeId] INT DEFAULT -1, [DefaultRate] DECIMAL(18,4) DEFAULT 0.0, [GSTApplicable] BIT DEFAULT 0,
+  [OperationalCostGroupId] INT DEFAULT -1, [AlternateAccountingCode] NVARCHAR(20) DEFAULT '',
+  [AlternateAccountingTaxType] NVARCHAR(20) DEFAULT '', [ProrateChargeMethodId] INT DEFAULT -1,
+  [CostAnalysisTypeId] INT DEFAULT -1, [ConvertToTons] BIT DEFAULT 0, [UnitOfMeasure] NVARCHAR(50) DEFAULT '',
+  [AllowManualQuantity] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[SundryCostTypeGrade] (
+  [SundryCostTypeGradeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SundryCostTypeId] INT DEFAULT -1,
+  [GradeId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[SundryCostTypeHandlingUnit] (
+  [SundryCostTypeHandlingUnitId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SundryCostTypeId] INT DEFAULT -1,
+  [HandlingUnitId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[SundryCostTypeProduce] (
+  [SundryCostTypeProduceId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SundryCostTypeId] INT DEFAULT -1,
+  [ProduceId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Supplier] (
+  [SupplierId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [EntityId] INT DEFAULT -1,
+  [SupplierCode] NVARCHAR(15) DEFAULT '', [SupplierDescription] NVARCHAR(MAX) DEFAULT '',
+  [SelfTruck] BIT DEFAULT 0, [ExternalSupplier] BIT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [LogisticsCustomer] INT DEFAULT 0, [DefaultCustomerCharge] INT DEFAULT 0,
+  [DefaultConsignmentType] INT DEFAULT 0, [LabelAddressText] NVARCHAR(100) DEFAULT '',
+  [HPin] NVARCHAR(50) DEFAULT '', [PropertyNumber] NVARCHAR(10) DEFAULT '',
+  [ExportSiteName] NVARCHAR(50) DEFAULT '', [ManualGrowerPayment] BIT DEFAULT 0,
+  [FreightPayeeCode] NVARCHAR(10) DEFAULT '', [GrowingRegionId] INT DEFAULT -1,
+  [GrowerPaymentApplicable] BIT DEFAULT 0, [PackingChargeApplicable] BIT DEFAULT 0,
+  [AllowMultiBatchPackruns] BIT DEFAULT 0, [DebtorId] INT DEFAULT -1, [NzGapNumber] NVARCHAR(50) DEFAULT '',
+  [NzGapExpiryDate] DATETIME DEFAULT '20991231', [DocProductionSite] NVARCHAR(20) DEFAULT '',
+  [InternalPackQuality] BIT DEFAULT 0, [RequiresPickRate] BIT DEFAULT 0, [InternalPickers] BIT DEFAULT 0,
+  [PaymentTermsId] INT DEFAULT -1, [ALRATRACode] NVARCHAR(50) DEFAULT '', [ALRATRARegistered] BIT DEFAULT 0,
+  [MarketerId] INT DEFAULT -1, [Longitude] NVARCHAR(20) DEFAULT '', [Latitude] NVARCHAR(20) DEFAULT '',
+  [ScaleRebateId] INT DEFAULT -1, [AccountingCode] NVARCHAR(20) DEFAULT '', [IsReceiptByVariety] BIT DEFAULT 0,
+  [AccountingBranchId] INT DEFAULT -1, [SpecifySupplierModule] BIT DEFAULT 0,
+  [CommitmentToSupply] BIT DEFAULT 0, [DontChargeCosts] BIT DEFAULT 0, [PaymentNote] NVARCHAR(MAX) DEFAULT '',
+  [GLCode] NVARCHAR(50) DEFAULT '', [GLDescription] NVARCHAR(50) DEFAULT '',
+  [EmptyContainerAccountId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[SupplierCostsTemplates] (
+  [SupplierCostsTemplatesId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SupplierId] INT DEFAULT -1,
+  [OperationalCostTemplateId] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[SupplierModule] (
+  [SupplierModuleId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SupplierId] INT DEFAULT -1,
+  [SupplierModuleCode] NVARCHAR(30) DEFAULT '', [SupplierModuleDescription] NVARCHAR(50) DEFAULT '',
+  [SupplierModuleAlias] NVARCHAR(50) DEFAULT '', [Area] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [DefaultForInventoryImport] BIT DEFAULT 0,
+  [SupplierModuleAddress] NVARCHAR(MAX) DEFAULT '', [DefaultForMarketStore] BIT DEFAULT 0,
+  [FacilityId] INT DEFAULT -1, [FairTrade] BIT DEFAULT 0, [HPin] NVARCHAR(50) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[SupplierModulePickerGroup] (
+  [SupplierModulePickerGroupId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SupplierModuleId] INT DEFAULT -1,
+  [PickerGroupId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[SupplierProductDeductionDefault] (
+  [SupplierProductDeductionDefaultID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SupplierID] INT DEFAULT -1,
+  [ProductID] INT DEFAULT -1, [DeductionTypeID] INT DEFAULT 0, [Rate] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[SupplierProductPricing] (
+  [SupplierProductPricingId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SupplierId] INT DEFAULT -1,
+  [ProductId] INT DEFAULT -1, [Price] DECIMAL(18,4) DEFAULT 0.0, [PricingPeriodId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[SupplierSpecificBrand] (
+  [SupplierSpecificBrandId] INT NOT NULL PRIMARY KEY, [SupplierId] INT DEFAULT -1, [BrandId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[SupplierSpecificVariety] (
+  [SupplierSpecificVarietyId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SupplierId] INT DEFAULT -1,
+  [VarietyId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[SupplierToPalletType] (
+  [SupplierToPalletTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SupplierId] INT DEFAULT -1,
+  [PalletTypeId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[SupplyPlan] (
+  [SupplyPlanId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SupplyPlanCode] NVARCHAR(10) DEFAULT '',
+  [SupplyPlanDescription] NVARCHAR(50) DEFAULT '', [Version] INT DEFAULT 0, [Active] BIT DEFAULT 1,
+  [StartDate] DATETIME DEFAULT GETDATE(), [EndDate] DATETIME DEFAULT '20991231',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[SupplyPlanLine] (
+  [SupplyPlanLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SupplyPlanId] INT DEFAULT 0,
+  [ProgrammeId] INT DEFAULT -1, [ProduceId] INT DEFAULT -1, [VarietyId] INT DEFAULT -1,
+  [BrandID] INT DEFAULT -1, [GrowingMethodId] INT DEFAULT -1, [PortId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [LabelledEnumId] INT DEFAULT 1, [PackTypeId] INT DEFAULT -1,
+  [GradeId] INT DEFAULT -1, [ProductSizeId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[SupplyPlanLineISO] (
+  [SupplyPlanLineISOId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SupplyPlanLineId] INT DEFAULT 0,
+  [ISOWeek] INT DEFAULT 0, [Total] INT DEFAULT 0, [Year] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[TagType] (
+  [TagTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [TagTypeCode] NVARCHAR(50) DEFAULT '',
+  [TagTypeDescription] NVARCHAR(100) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[TemperatureSet] (
+  [TemperatureSetId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [Code] NVARCHAR(50) DEFAULT '',
+  [Description] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[TemperatureSetToTemperatureType] (
+  [TemperatureSetToTemperatureTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [TemperatureSetId] INT DEFAULT -1,
+  [TemperatureTypeId] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[TemperatureType] (
+  [TemperatureTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [Code] NVARCHAR(50) DEFAULT '',
+  [Description] NVARCHAR(50) DEFAULT '', [Initial] NVARCHAR(1) DEFAULT '', [SortOrder] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[TemplateGraderSetup] (
+  [TemplateGraderSetupId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [TemplateGraderSetupCode] NVARCHAR(20) DEFAULT '', [TemplateGraderSetupName] NVARCHAR(50) DEFAULT '',
+  [VarietyId] INT DEFAULT -1, [FacilityId] INT DEFAULT -1, [ProduceID] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [PrintPalletCards] BIT DEFAULT 0, [PrintPackLabels] BIT DEFAULT 0,
+  [PalletCardFormatId] INT DEFAULT -1, [MarketId] INT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[TemplateGraderSetupToGrader] (
+  [TemplateGraderSetupToGraderId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [TemplateGraderSetupId] INT DEFAULT 0,
+  [GraderId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[TemplatePackJob] (
+  [TemplatePackJobId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [TemplateGraderSetupId] INT DEFAULT 0,
+  [ProductId] INT DEFAULT -1, [LabelTypeId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [GraderId] INT DEFAULT -1, [PalletiseModeId] INT DEFAULT -1, [PalletTypeId] INT DEFAULT -1,
+  [CustomerGroupId] INT DEFAULT -1, [TemplatePackJobColour] INT DEFAULT 0, [PalletIndicatorId] INT DEFAULT -1,
+  [PrintPalletCards] BIT DEFAULT 0, [PrintPackLabels] BIT DEFAULT 0, [PalletCardFormatId] INT DEFAULT -1,
+  [MarketId] INT DEFAULT -1, [PrintInnerLabels] BIT DEFAULT 0, [InnerLabelQuantity] INT DEFAULT 0,
+  [SecondaryLabelTypeId] INT DEFAULT -1, [PalletId] INT DEFAULT -1, [DistancePerBin] DECIMAL(18,4) DEFAULT 0.0,
+  [Weight] DECIMAL(18,4) DEFAULT 0.0, [PromptForPackQuantity] BIT DEFAULT 0, [PromptForPalletType] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[TemplatePackJobPalletIndicator] (
+  [TemplatePackJobPalletIndicatorId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [TemplatePackJobId] INT DEFAULT 0,
+  [PalletIndicatorId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[TemplatePackJobToPrintingStationArea] (
+  [TemplatePackJobToPrintingStationAreaId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [TemplatePackJobId] INT DEFAULT 0, [PrintingStationAreaId] INT DEFAULT 0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[TempRecorderPallet] (
+  [TempRecorderPalletId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PalletId] INT DEFAULT -1,
+  [DespatchId] INT DEFAULT -1, [DespatchTempRecorder] INT DEFAULT 0,
+  [DespatchTempRecorderValue] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ThroughputChargeRate] (
+  [ThroughputChargeRateId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ThroughputTypeId] INT DEFAULT -1,
+  [VarietyId] INT DEFAULT -1, [GradeId] INT DEFAULT -1, [Rate] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [ProposedRate] DECIMAL(18,4) DEFAULT 0.0
+)
+GO
+CREATE TABLE [dbo].[ThroughputComponent] (
+  [ThroughputComponentId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ThroughputComponentCode] NVARCHAR(10) DEFAULT '', [ThroughputComponentDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ThroughputType] (
+  [ThroughputTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ThroughputTypeCode] NVARCHAR(10) DEFAULT '',
+  [ThroughputTypeDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ThroughputTypeComponentRate] (
+  [ThroughputTypeComponentRateId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ThroughputTypeId] INT DEFAULT -1,
+  [ThroughputComponentId] INT DEFAULT 0, [VarietyId] INT DEFAULT -1, [GradeId] INT DEFAULT -1,
+  [CostRate] DECIMAL(18,4) DEFAULT 0.0, [ChargeRate] DECIMAL(18,4) DEFAULT 0.0,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [RecalculateRequired] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[TokenAuthentication] (
+  [TokenAuthenticationId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ApiKeyId] INT DEFAULT 0,
+  [Token] NVARCHAR(MAX) DEFAULT '', [Expiration] DATETIME DEFAULT '20991231',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Trader] (
+  [TraderId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [TraderCode] NVARCHAR(10) DEFAULT '',
+  [TraderDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[TransHeader] (
+  [TransHeaderId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [Reference] NVARCHAR(100) DEFAULT '',
+  [Description] NVARCHAR(100) DEFAULT '', [AppUserId] INT DEFAULT -1, [ComputerName] NVARCHAR(100) DEFAULT '',
+  [SoftwareVersion] NVARCHAR(13) DEFAULT '', [TransTypeId] INT DEFAULT 0,
+  [TransactionDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[TransPack] (
+  [TransPackID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [TransHeaderID] INT DEFAULT 0, [PackID] INT DEFAULT 0,
+  [PackNumber] NVARCHAR(MAX) DEFAULT '', [PlantingID] INT DEFAULT -1, [PackrunID] INT DEFAULT -1,
+  [PackedOnDate] DATETIME DEFAULT '20991231', [BestBeforeDate] DATETIME DEFAULT '20991231',
+  [ProductID] INT DEFAULT -1, [PalletID] INT DEFAULT -1, [PackStatusID] INT DEFAULT 0,
+  [PackedOrderLineID] INT DEFAULT 0, [ReTippedPackrunID] INT DEFAULT 0, [PackJobID] INT DEFAULT -1,
+  [DespatchDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [DespatchRef] NVARCHAR(50) DEFAULT '', [OrderID] INT DEFAULT -1,
+  [DespatchStatusID] INT DEFAULT -1, [Truck] NVARCHAR(50) DEFAULT '', [Driver] NVARCHAR(50) DEFAULT '',
+  [EntityAddressID] INT DEFAULT -1, [DeliveryNote] NVARCHAR(MAX) DEFAULT '', [DespatchID] INT DEFAULT -1,
+  [DespatchOrderLineID] INT DEFAULT 0, [ReasonForLossID] INT DEFAULT -1,
+  [WriteOffValue] DECIMAL(18,4) DEFAULT 0.0, [ConsignmentID] INT DEFAULT 0, [SupplierID] INT DEFAULT -1,
+  [Exported] BIT DEFAULT 0, [LocalTransportCompanyID] INT DEFAULT 0,
+  [OutofTownTransportCompanyID] INT DEFAULT 0, [CharageableFreight] BIT DEFAULT 0, [Reprint] BIT DEFAULT 0,
+  [Contract] BIT DEFAULT 0, [BatchId] INT DEFAULT -1, [FacilityId] INT DEFAULT -1,
+  [InwardsReceiptId] INT DEFAULT -1, [Weight] DECIMAL(18,4) DEFAULT 0.0, [DespatchPackId] INT DEFAULT 0,
+  [CreditNoteId] INT DEFAULT -1, [CreditRate] DECIMAL(18,4) DEFAULT 0.0, [DebitRate] DECIMAL(18,4) DEFAULT 0.0,
+  [ReworkRunPackId] INT DEFAULT 0, [ReworkResultId] INT DEFAULT -1, [ReworkRunId] INT DEFAULT -1,
+  [CustomerId] INT DEFAULT -1, [PackrunQcLotId] INT DEFAULT -1, [CustomerPackingNumber] NVARCHAR(20) DEFAULT '',
+  [GSTApplicable] BIT DEFAULT 0, [DisplayUntilDate] DATETIME DEFAULT '20991231',
+  [HarvestDate] DATETIME DEFAULT '20991231', [FirstPackAdded] BIT DEFAULT 0, [LastPackRemoved] BIT DEFAULT 0,
+  [PalletSpaces] DECIMAL(18,4) DEFAULT 0.0, [ChepDocketNumber] NVARCHAR(50) DEFAULT '',
+  [PackrunChargeTypeId] INT DEFAULT -1, [LoadingComplete] BIT DEFAULT 0, [InProgress] BIT DEFAULT 0,
+  [PackagingTransTypeId] INT DEFAULT 0, [ExternalPackNumber] NVARCHAR(20) DEFAULT '',
+  [PayrollExported] BIT DEFAULT 0, [PickerID] INT DEFAULT -1, [OldPickerId] INT DEFAULT -1,
+  [FieldPackQualityId] INT DEFAULT -1, [OldFieldPackQualityId] INT DEFAULT -1, [PickRateId] INT DEFAULT -1,
+  [OldPickRateId] INT DEFAULT -1, [TempPalletId] INT DEFAULT -1, [DebitNoteId] INT DEFAULT -1,
+  [SequenceNumber] INT DEFAULT 0, [FairTrade] BIT DEFAULT 0, [PrintingStationAreaId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[TransPackagingMaterialInventory] (
+  [TransPackagingMaterialInventoryId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [TransHeaderId] INT DEFAULT 0,
+  [PackagingMaterialInventoryId] INT DEFAULT 0, [FacilityId] INT DEFAULT -1,
+  [PackagingMaterialId] INT DEFAULT -1, [AvailableStock] DECIMAL(18,4) DEFAULT 0.0,
+  [InUse] DECIMAL(18,4) DEFAULT 0.0, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [Reference] NVARCHAR(50) DEFAULT '', [CostPrice] DECIMAL(18,4) DEFAULT 0.0,
+  [InvoiceChargeRate] DECIMAL(18,4) DEFAULT 0.0, [CurrentAvailableStock] DECIMAL(18,4) DEFAULT 0.0,
+  [CurrentInUseStock] DECIMAL(18,4) DEFAULT 0.0, [PackagingPurchaseOrderId] INT DEFAULT -1,
+  [AdjustmentReasonId] INT DEFAULT -1, [BatchNumber] NVARCHAR(50) DEFAULT '',
+  [PackagingLocationId] INT DEFAULT -1, [ReturnToLocation] BIT DEFAULT 0, [Exported] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[TransPallet] (
+  [TransPalletID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [TransHeaderID] INT, [PalletID] INT DEFAULT -1,
+  [PalletNumber] NVARCHAR(MAX) DEFAULT '', [PalletStatusID] INT DEFAULT -1, [PalletTypeID] INT DEFAULT -1,
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [DespatchID] INT DEFAULT -1, [SortOrder] INT DEFAULT 0, [InwardsReceiptId] INT DEFAULT -1,
+  [FacilityId] INT DEFAULT -1, [TippedPackrunId] INT DEFAULT -1, [FullPalletNumber] NVARCHAR(50) DEFAULT '',
+  [AllowMixedMaterial] BIT DEFAULT 0, [MixedMaterial] BIT DEFAULT 0, [LocationRoomId] INT DEFAULT -1,
+  [LocationRowId] INT DEFAULT -1, [LocationColumn] INT DEFAULT 0, [CreditNoteId] INT DEFAULT -1,
+  [TruckLoadId] INT DEFAULT -1, [LoadedDate] DATETIME DEFAULT '20991231', [TruckLoadPosition] INT DEFAULT 0,
+  [CustomerId] INT DEFAULT -1, [OrderId] INT DEFAULT -1, [PartialReturn] BIT DEFAULT 0,
+  [MarketId] INT DEFAULT -1, [SkipReceiptValidation] BIT DEFAULT 0, [Weight] DECIMAL(18,4) DEFAULT 0.0,
+  [TemperatureTypeId] INT DEFAULT 0, [PalletTemperatureValue] NVARCHAR(50), [PalletIndicatorId] INT DEFAULT -1,
+  [PalletTreatmentId] INT DEFAULT 0, [HarvestEventId] INT DEFAULT -1, [StorageTypeId] INT DEFAULT -1,
+  [PickTypeId] INT DEFAULT -1, [DespatchDate] DATETIME, [SourcePalletId] INT DEFAULT -1,
+  [AlternatePalletNumber] NVARCHAR(20) DEFAULT '', [DebitNoteId] INT DEFAULT -1,
+  [LocationColumnId] INT DEFAULT -1, [LocationHeightId] INT DEFAULT -1, [LocationRoomAreaId] INT DEFAULT -1,
+  [ProductIssueId] INT, [ExternalPalletNumber] NVARCHAR(50) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[TransPalletPrintJob] (
+  [TransPalletPrintJobId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [TransHeaderid] INT DEFAULT 0,
+  [PalletId] INT DEFAULT -1, [PalletCardTypeId] INT DEFAULT -1, [PalletCardFormatId] INT DEFAULT -1,
+  [PrinterId] INT DEFAULT 0, [DeletedDate] DATETIME DEFAULT '20991231', [NetworkShare] NVARCHAR(500) DEFAULT '',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[TransportCompany] (
+  [TransportCompanyId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [TransportCompanyCode] NVARCHAR(10) DEFAULT '',
+  [TransportCompanyDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [CurrentFuelLevy] DECIMAL(18,4) DEFAULT 0.0, [Colour] INT DEFAULT 0, [EmailAddress] NVARCHAR(MAX) DEFAULT '',
+  [FreightEdiExportFormatId] INT DEFAULT -1, [ContactDetails] NVARCHAR(MAX) DEFAULT '',
+  [InsuranceCompany] NVARCHAR(50) DEFAULT '', [UseForTruckloads] BIT DEFAULT 0,
+  [IncludeLogoOnDispatchDocs] BIT DEFAULT 0, [TransportCompanyLogo] VARBINARY(MAX),
+  [AccountNumber] NVARCHAR(10) DEFAULT '', [GstNumber] NVARCHAR(50) DEFAULT '',
+  [CustomFileFormatId] INT DEFAULT -1, [EdiDeliveryMethodId] INT DEFAULT -1, [SCAC] NVARCHAR(10) DEFAULT '',
+  [ExternalPackagingAccount] NVARCHAR(100) DEFAULT ''
+)
+GO
+CREATE TABLE [dbo].[TransType] (
+  [TransTypeId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [TransTypeCode] NVARCHAR(10) DEFAULT '',
+  [TransTypeDescription] NVARCHAR(50) DEFAULT '', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [InwardsTransType] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[TruckLoad] (
+  [TruckLoadId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [TruckLoadNumber] NVARCHAR(100) DEFAULT '',
+  [DriverId] INT DEFAULT -1, [TruckLoadDate] DATETIME DEFAULT GETDATE(),
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [FacilityId] INT DEFAULT -1, [TransportCompanyId] INT DEFAULT -1,
+  [Comments] NVARCHAR(MAX) DEFAULT '', [TruckReference] NVARCHAR(50) DEFAULT '', [FullSpaces] INT DEFAULT 0,
+  [ActualDepartureDate] DATETIME DEFAULT '20991231'
+)
+GO
+CREATE TABLE [dbo].[TruckLoadDocumentPrint] (
+  [TruckLoadDocumentPrintID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [TruckLoadDocumentPrintDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[TruckLoadPallet] (
+  [TruckLoadPalletId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [TruckLoadId] INT DEFAULT 0,
+  [PalletId] INT DEFAULT -1, [TruckLoadPosition] INT DEFAULT 0, [DespatchId] INT DEFAULT -1,
+  [LoadedDate] DATETIME DEFAULT '20991231', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[TruckLoadReportFormat] (
+  [TruckLoadReportFormatId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [TruckLoadReportFormatCode] NVARCHAR(20) DEFAULT '',
+  [TruckLoadReportFormatDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[TwoICCustomerPackagingSupplierAccount] (
+  [TwoICCustomerPackagingSupplierAccountId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CustomerID] INT DEFAULT -1,
+  [PackagingMaterialSupplierId] INT DEFAULT -1, [AccountNumber] NVARCHAR(100) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[TwoICTransportCompanyPackagingSupplierAccount] (
+  [TwoICTransportCompanyPackagingSupplierAccountId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [TransportCompanyId] INT DEFAULT -1, [PackagingMaterialSupplierId] INT DEFAULT -1,
+  [AccountNumber] NVARCHAR(100) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[UnitOfMeasure] (
+  [UnitOfMeasureId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [UnitOfMeasureCode] NVARCHAR(10) DEFAULT '',
+  [UnitOfMeasureDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [IsPurchaseOrderUOM] BIT DEFAULT 0, [IsPackrunUOM] BIT DEFAULT 0
+)
+GO
+CREATE TABLE [dbo].[UserPalletCardPrinter] (
+  [UserPalletCardPrinterId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [AppUserId] INT DEFAULT -1,
+  [PalletCardFormatId] INT DEFAULT -1, [PrinterId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Variety] (
+  [VarietyId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ProduceId] INT DEFAULT -1,
+  [VarietyCode] NVARCHAR(10) DEFAULT '', [VarietyDescription] NVARCHAR(50) DEFAULT '',
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [WasteProductId] INT DEFAULT -1, [OverpackProductId] INT DEFAULT -1,
+  [ALRATRACode] NVARCHAR(50) DEFAULT '', [AlternativeDescription] NVARCHAR(50) DEFAULT '',
+  [DaysToGerminate] INT DEFAULT 0, [SeedLotCode] NVARCHAR(50) DEFAULT '',
+  [DefaultTCERate] DECIMAL(18,4) DEFAULT 0.0, [VarietyColour] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[Vendor] (
+  [VendorId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [VendorCode] NVARCHAR(10) DEFAULT '',
+  [VendorDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL, [EntityId] INT DEFAULT -1
+)
+GO
+CREATE TABLE [dbo].[Vessel] (
+  [VesselId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [VesselCode] NVARCHAR(50) DEFAULT '',
+  [VesselDescription] NVARCHAR(50) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[VisibleCharacteristic] (
+  [VisibleCharacteristicId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [CharacteristicParentId] INT DEFAULT 0,
+  [VisibleCharacteristicIds] NVARCHAR(MAX) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL
+)
+GO
+CREATE TABLE [dbo].[WebPortalUser] (
+  [WebPortalUserId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SecurityGroupId] INT DEFAULT -1,
+  [Username] NVARCHAR(50) DEFAULT '', [Password] NVARCHAR(50) DEFAULT '', [AccountStatus] BIT DEFAULT 0,
+  [Firstname] NVARCHAR(50) DEFAULT '', [Surname] NVARCHAR(50) DEFAULT '',
+  [EmailAddress] NVARCHAR(100) DEFAULT '', [DeletedDate] DATETIME DEFAULT '20991231',
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL,
+  [ASPUserId] UNIQUEIDENTIFIER
+)
+GO
+CREATE TABLE [dbo].[WriteOffPack] (
+  [WriteOffPackId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackID] INT DEFAULT 0, [PalletId] INT DEFAULT -1,
+  [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
+  [ConcurTimeStamp] ROWVERSION NOT NULL, [AppUserId] INT DEFAULT -1, [ComputerName] NVARCHAR(50) DEFAULT ''
+)
+GO
+INSERT INTO [dbo].[AccountingSystem] ([AccountingSystemId], [AccountingSystemCode], [AccountingSystemDescription]) VALUES
+  (1, 'Geni', 'Geni'), (2, 'Exchequer', 'Exchequer'), (3, 'Greentree', 'Greentree'), (4, 'Xero', 'Xero'),
+  (5, 'MyoBAdvanc', 'Myo B Advance'), (6, 'Myob', 'Myob'), (7, 'Xeropp', 'Xeropp'),
+  (8, 'MyoBAccoun', 'Myo B Account Right'), (12, 'Xerobna', 'Xerobna'), (13, 'MSGP', 'MSGP'),
+  (14, 'Custom', 'Custom'), (15, 'BusinessCe', 'Business Central');
+GO
+INSERT INTO [dbo].[AttributeType] ([AttributeTypeId], [AttributeType]) VALUES
+  (1, 'Supplier'), (2, 'Location'), (3, 'Customer'), (4, 'Marketer'), (5, 'Product');
+GO
+INSERT INTO [dbo].[BankAccountFormat] ([BankAccountFormatId], [BankAccountFormatCode], [BankAccountFormatDescription]) VALUES
+  (1, 'Nz', 'Nz'), (2, 'Aus', 'Aus');
+GO
+INSERT INTO [dbo].[BankingExportFormat] ([BankingExportFormatId], [BankingExportDescription]) VALUES
+  (1, 'Anz'), (2, 'Bnz'), (3, 'Asb');
+GO
+INSERT INTO [dbo].[BatchCreationRule] ([BatchCreationRuleId], [BatchCreationRuleCode]) VALUES
+  (1, 'FarmBatchCreationRule'), (2, 'BatchPerPlanting');
+GO
+INSERT INTO [dbo].[BinFillingMode] ([BinFillingModeId], [BinFillingModeCode], [BinFillingModeDescription]) VALUES
+  (3, 'Add', 'Add'), (4, 'AddDifference', 'Add Difference'), (5, 'Both', 'Both');
+GO
+INSERT INTO [dbo].[CharacteristicParent] ([CharacteristicParentId], [CharacteristicParentDescription]) VALUES
+  (1, 'Despatch'), (2, 'Credit Note'), (3, 'Purchase Order'), (4, 'Packrun'), (5, 'Template'),
+  (6, 'Payment Account'), (7, 'Payment Account Operational Cost'), (8, 'Debit'), (9, 'Sell Line'),
+  (10, 'Payment Pool'), (11, 'Cash On Delorvery'), (12, 'Pack'), (13, 'Purchase Order Header');
+GO
+INSERT INTO [dbo].[CharacteristicType] ([CharacteristicTypeId], [CharacteristicTypeDescription]) VALUES
+  (1, 'Grade'), (2, 'Grower Marketer'), (3, 'Brand'), (4, 'Supplier'), (5, 'Variety'), (6, 'Growing Method'),
+  (7, 'Pack Type'), (8, 'Handling Unit'), (9, 'Pack Date'), (10, 'Product Size'), (11, 'Fruit Label'),
+  (12, 'Item Brand'), (13, 'Produce'), (14, 'Product Group'), (15, 'Sub Variety'), (16, 'Packrun'),
+  (17, 'Harvest Date'), (18, 'Season'), (19, 'Customer'), (20, 'Customer Group'), (21, 'Order Date'),
+  (22, 'Despatch Date'), (23, 'Handling Unit Type');
+GO
+INSERT INTO [dbo].[ChargeBasis] ([ChargeBasisId], [ChargeBasisCode], [ChargeBasisDescription]) VALUES
+  (1, 'Normal', 'Normal'), (2, 'AdjustedNo', 'Adjusted Normal'), (3, 'Override', 'Override');
+GO
+INSERT INTO [dbo].[ChargeMethod] ([ChargeMethodID], [ChargeMethodCode], [ChargeMethodDescription]) VALUES
+  (-1, 'FlatRate', 'Flat Rate'), (1, 'PerUnitPacked', 'Per Unit Packed'), (2, 'PerKgPacked', 'Per Kg Packed'),
+  (3, 'PerUnitSold', 'Per Unit Sold'), (4, 'PerKgSold', 'Per Kg Sold'),
+  (5, 'PercentageofSales', 'Percentageof Sales'), (6, 'PercentageofPacked', 'Percentageof Packed'),
+  (7, 'FlatCharge', 'Flat Charge'), (8, 'OoTCalculation', 'Oo T Calculation'),
+  (9, 'PerPalletSpace', 'Per Pallet Space'), (10, 'PerPallet', 'Per Pallet'), (11, 'PerLoad', 'Per Load'),
+  (12, 'PerCountPacked', 'Per Count Packed'), (13, 'PerCountSold', 'Per Count Sold'),
+  (15, 'PercentageOfPurchase', 'Percentage Of Purchase'), (16, 'PerKgReceived', 'Per Kg Received'),
+  (17, 'PerUnitReceived', 'Per Unit Received'), (18, 'PerUnitFromPackrun', 'Per Unit From Packrun'),
+  (19, 'PerKgFromPackrun', 'Per Kg From Packrun'), (20, 'PerCountFromPackrun', 'Per Count From Packrun'),
+  (21, 'SmallPackrun', 'Small Packrun'), (22, 'PoorQuality', 'Poor Quality'), (23, 'PerTCE', 'Per TCE'),
+  (24, 'PerCount', 'Per Count'), (25, 'PerPackTipped', 'Per Pack Tipped'),
+  (26, 'PerPalletTipped', 'Per Pallet Tipped'), (27, 'PerCountTipped', 'Per Count Tipped'),
+  (28, 'PerTCETipped', 'Per TCE Tipped'), (29, 'PerKGTipped', 'Per KG Tipped'),
+  (30, 'PerPackPacked', 'Per Pack Packed'), (31, 'PerTCEPacked', 'Per TCE Packed'),
+  (32, 'DespatchPack', 'Despatch Pack'), (33, 'Despatchkg', 'Despatchkg'),
+  (34, 'DespatchCount', 'Despatch Count'), (35, 'Despatchtce', 'Despatchtce'),
+  (36, 'DespatchPallets', 'Despatch Pallets'), (37, 'FairTradeDespatchPac', 'Fair Trade Despatch Pack'),
+  (38, 'CreditedPack', 'Credited Pack'), (39, 'CreditedPallet', 'Credited Pallet'),
+  (40, 'Creditedkg', 'Creditedkg'), (41, 'Creditedtce', 'Creditedtce'), (42, 'CreditedCount', 'Credited Count'),
+  (43, 'DebitedPack', 'Debited Pack'), (44, 'DebitedPallet', 'Debited Pallet'), (45, 'Debitedkg', 'Debitedkg'),
+  (46, 'Debitedtce', 'Debitedtce'), (47, 'DebitedCount', 'Debited Count'),
+  (48, 'PercentageOfFob', 'Percentage Of Fob'), (101, 'SalesPercentWeighted', 'Sales Percent Weighted'),
+  (102, 'PerWeightHandler', 'Per Weight Handler'), (103, 'UnitsAndTypesDummy', 'Units And Types Dummy'),
+  (104, 'Total', 'Total'), (105, 'PerKilo', 'Per Kilo'), (106, 'PackPerKilo', 'Pack Per Kilo'),
+  (107, 'PerCarton', 'Per Carton'), (108, 'BinPerCarton', 'Bin Per Carton'),
+  (109, 'FruitPerPackBaseCost', 'Fruit Per Pack Base Cost'),
+  (110, 'FruitPerPackEntirePo', 'Fruit Per Pack Entire Pool'), (111, 'GrossSales', 'Gross Sales'),
+  (112, 'GrossWeight', 'Gross Weight'), (113, 'NetWeight', 'Net Weight'),
+  (114, 'CartonsProduced', 'Cartons Produced'), (115, 'CartonsProducedAskCo', 'Cartons Produced Ask Configure'),
+  (116, 'GrowerCartonsProduce', 'Grower Cartons Produced'), (117, 'Coldstore', 'Coldstore'),
+  (118, 'Coldstore82', 'Coldstore82'), (119, 'LocalArrangement', 'Local Arrangement');
+GO
+INSERT INTO [dbo].[CommsMethod] ([CommsMethodId], [CommsMethodCode], [CommsMethodDescription]) VALUES
+  (1, 'Standard', 'Standard'), (2, 'EvdaNia', 'Evda Nia'), (3, 'DraraVio', 'Drara Vio'),
+  (4, 'StarNet', 'Star Net'), (5, 'TCPIPNetwork', 'TCPIP Network');
+GO
+INSERT INTO [dbo].[CostAnalysisType] ([CostAnalysisTypeId], [CostAnalysisTypeCode], [CostAnalysisTypeDescription]) VALUES
+  (-1, 'Standard', 'Standard'), (1, 'FreeOnBoar', 'Free On Board'), (2, 'ProductCos', 'Product Cost');
+GO
+INSERT INTO [dbo].[CostType] ([CostTypeId], [CostTypeCode], [CostTypeDescription], [AccountingDescription]) VALUES
+  (-5, 'HireageIte', 'Hireage Item Refund', 'Hireage Item Refund'),
+  (-4, 'InwardsFre', 'Inwards Freight', 'Inwards Freight'), (-3, 'Throughput', 'Throughput', 'Throughput'),
+  (-2, 'Freight', 'Freight', 'Freight');
+GO
+INSERT INTO [dbo].[CreditType] ([CreditTypeID], [CreditTypeDescription]) VALUES
+  (1, 'Stock Return'), (2, 'Price Negotiation'), (3, 'Write Off');
+GO
+INSERT INTO [dbo].[CustomerMobileProductAttribute] ([CustomerMobileProductAttributeId]) VALUES
+  (1), (2), (3), (4), (5), (6), (7), (8), (9), (10);
+GO
+INSERT INTO [dbo].[CustomerPlanType] ([CustomerPlanTypeId], [CustomerPlanTypeDescription]) VALUES
+  (1, 'Customer Only'), (2, 'Customer Group And Region');
+GO
+INSERT INTO [dbo].[CustomerPricingImportFormat] ([CustomerPricingImportFormatId], [CustomerPricingImportFormatCode], [CustomerPricingImportFormatDescription]) VALUES
+  (1, 'Aldi', 'Aldi');
+GO
+INSERT INTO [dbo].[CustomFileFormatExportSource] ([CustomFileFormatExportSourceId], [CustomFileFormatExportSourceCode], [CustomFileFormatExportSourceDescription]) VALUES
+  (1, 'InwardsReceipt', 'Inwards Receipt'), (2, 'Despatch', 'Despatch'), (3, 'Packrun', 'Packrun'),
+  (4, 'OperationalCosts', 'Operational Costs'), (5, 'PurchaseOrders', 'Purchase Orders'),
+  (6, 'PackagingPurchaseOrd', 'Packaging Purchase Orders'), (7, 'SalesInvoice', 'Sales Invoice'),
+  (8, 'CreditInvoice', 'Credit Invoice'), (9, 'DebitInvoice', 'Debit Invoice');
+GO
+INSERT INTO [dbo].[CustomFileFormatFileType] ([CustomFileFormatFileTypeId], [CustomFileFormatFileTypeCode], [CustomFileFormatFileTypeDescription]) VALUES
+  (1, 'Csv', 'Csv'), (2, 'Excel', 'Excel'), (3, 'CsvFileHea', 'Csv File Header And Lines');
+GO
+INSERT INTO [dbo].[CustomFileFormatImportMethod] ([CustomFileFormatImportMethodId], [CustomFileFormatImportMethodDescription]) VALUES
+  (1, 'Alternate Pallet Number Update'), (2, 'Inwards Receipt Import'), (3, 'Sales Invoice Import'),
+  (4, 'Payment Account Subsidy Import'), (5, 'Order Import');
+GO
+INSERT INTO [dbo].[CustomFileFormatInvoiceType] ([CustomFileFormatInvoiceTypeId], [CustomFileFormatInvoiceTypeCode], [CustomFileFormatInvoiceTypeDescription]) VALUES
+  (1, 'XeroSalesInvoice', 'Xero Sales Invoice');
+GO
+INSERT INTO [dbo].[CustomFileFormatMappingFormatType] ([CustomFileFormatMappingFormatTypeId], [CustomFileFormatMappingFormatTypeDescription]) VALUES
+  (-1, 'Default'), (1, 'Free Text'), (2, 'Decimal'), (3, 'Weightlb'), (4, 'Percentage'), (5, 'Date'),
+  (6, 'Dateand Time'), (7, 'Time'), (8, 'Weightkg'), (9, 'Currency'), (10, 'Date US'), (11, 'Date NZ');
+GO
+INSERT INTO [dbo].[CustomFileFormatMappingGroupType] ([CustomFileFormatMappingGroupTypeId], [CustomFileFormatMappingGroupTypeDescription]) VALUES
+  (1, 'Group By'), (2, 'Sum'), (3, 'Count'), (4, 'Minimum'), (5, 'Maximum');
+GO
+INSERT INTO [dbo].[CustomFileFormatMappingSortType] ([CustomFileFormatMappingSortTypeId], [CustomFileFormatMappingSortTypeDescription]) VALUES
+  (1, 'Ascending'), (2, 'Descending');
+GO
+INSERT INTO [dbo].[CustomFileFormatSecondaryExportSource] ([CustomFileFormatSecondaryExportSourceId], [ViewDescription]) VALUES
+  (1, 'Sales Invoice Pallet Summary'), (2, 'Sales Invoice Handling Unit Summary'),
+  (3, 'Sales Invoice Packaging Material Summary');
+GO
+INSERT INTO [dbo].[CustomFileFormatType] ([CustomFileFormatTypeId], [CustomFileFormatTypeDescription]) VALUES
+  (1, 'Import'), (2, 'Export');
+GO
+INSERT INTO [dbo].[CustomPalletCardReportFormat] ([CustomPalletCardReportFormatId], [CustomPalletCardReportFormatCode], [CustomPalletCardReportFormatDescription]) VALUES
+  (1, 'Avocado', 'Avocado'), (2, 'CherriesLocal', 'Cherries Local'), (3, 'CherriesExport', 'Cherries Export'),
+  (4, 'FullPlusPacks', 'Full Plus Packs'), (5, 'TalveVik', 'Talve Vik'),
+  (6, 'SelriVelOverflowAllo', 'Selri Vel Overflow Allowed'),
+  (7, 'SelriVelOverflowNotA', 'Selri Vel Overflow Not Allowed');
+GO
+INSERT INTO [dbo].[DataMappingRecordType] ([DataMappingRecordTypeId], [DataMappingRecordTypeCode], [DataMappingRecordTypeDescription]) VALUES
+  (1, 'Supplier', 'Supplier'), (2, 'Customer', 'Customer'), (3, 'PackagingSupplier', 'Packaging Supplier');
+GO
+INSERT INTO [dbo].[DateType] ([DateTypeId], [DateTypeDescription]) VALUES
+  (1, 'Required By'), (2, 'Order Date'), (3, 'Despatch Date'), (4, 'Estimated Arrival Date');
+GO
+INSERT INTO [dbo].[DebitType] ([DebitTypeId], [Description]) VALUES
+  (1, 'Price Increase');
+GO
+INSERT INTO [dbo].[DespatchDocument] ([DespatchDocumentId], [DespatchDocumentCode], [DespatchDocumentDescription]) VALUES
+  (-3, 'AllWarehouseDocuments', 'All Warehouse Documents'),
+  (-2, 'AllCustomerDocuments', 'All Customer Documents'), (1, 'Invoice', 'Invoice'),
+  (2, 'BillOfLading', 'Bill Of Lading'), (3, 'PalletTag', 'Pallet Tag'),
+  (4, 'SaleConfirmation', 'Sale Confirmation'), (5, 'PickTicket', 'Pick Ticket'),
+  (6, 'PassingNotice', 'Passing Notice'), (7, 'CarrierConfirmation', 'Carrier Confirmation');
+GO
+INSERT INTO [dbo].[DespatchProductSummaryChargeType] ([DespatchProductSummaryChargeTypeId], [DespatchProductSummaryChargeTypeCode], [DespatchProductSummaryChargeTypeDescription]) VALUES
+  (1, 'PurchasePr', 'Purchase Price'), (2, 'HandlingUn', 'Handling Unit Charge'),
+  (3, 'PalletChar', 'Pallet Charge'), (4, 'PurchaseOr', 'Purchase Order Operational Cost'),
+  (5, 'DespatchOp', 'Despatch Operational Cost'), (6, 'CreditOper', 'Credit Operational Cost'),
+  (7, 'PackrunOpe', 'Packrun Operational Cost'), (8, 'DebitOpera', 'Debit Operational Cost');
+GO
+INSERT INTO [dbo].[DespatchProductSummaryType] ([DespatchProductSummaryTypeId], [DespatchProductSummaryTypeCode]) VALUES
+  (-1, 'Standard'), (1, 'Credit'), (2, 'Debit');
+GO
+INSERT INTO [dbo].[DespatchStatus] ([DespatchStatusID], [DespatchStatusDescription]) VALUES
+  (5, 'Invalid');
+GO
+INSERT INTO [dbo].[DOCType] ([DOCTypeId], [DOCTypeCode], [DOCTypeDescription]) VALUES
+  (1, 'VeldeRix', 'Velde Rix'), (2, 'Generic', 'Generic'), (3, 'AvailableMarkets', 'Available Markets');
+GO
+INSERT INTO [dbo].[EdiDeliveryMethodType] ([EdiDeliveryMethodTypeId], [EdiDeliveryMethodTypeDescription]) VALUES
+  (1, 'Email'), (2, 'File Export'), (3, 'Ftp'), (4, 'Ftp And Email'), (5, 'File Export And Email');
+GO
+INSERT INTO [dbo].[EdiExportFormat] ([EdiExportFormatId], [EdiExportFormatCode], [EdiExportFormatDescription]) VALUES
+  (1, 'MarketGardenersedIFi', 'Market Gardenersed I File Export'),
+  (2, 'SyviVikedIExport', 'Syvi Viked I Export'), (3, 'SFedIExport', 'S Fed I Export'),
+  (4, 'JPExports', 'JP Exports'), (5, 'B2BeExport', 'B2 Be Export'),
+  (6, 'TrueCommerceExport', 'True Commerce Export'), (7, 'PrilaVikOrderExport', 'Prila Vik Order Export');
+GO
+INSERT INTO [dbo].[EdiReportingUnit] ([EdiReportingUnitId], [EdiReportingDescription]) VALUES
+  (1, 'K Gs'), (2, 'Count'), (3, 'K Gsand Count');
+GO
+INSERT INTO [dbo].[EmptyContainerTransactionType] ([EmptyContainerTransactionTypeId], [EmptyContainerTransactionTypeDescription]) VALUES
+  (1, 'Create New Bins'), (2, 'Return Empty'), (3, 'Return Full'), (4, 'Write Off'), (5, 'Issue'),
+  (6, 'Receipt');
+GO
+INSERT INTO [dbo].[EntityCommunicationType] ([EntityCommunicationTypeId], [EntityCommunicationTypeDescription]) VALUES
+  (1, 'Phone'), (2, 'Fax'), (3, 'Mobile'), (4, 'Email');
+GO
+INSERT INTO [dbo].[FileObjectType] ([FileObjectTypeId], [FileObjectTypeCode], [FileObjectTypeDescription]) VALUES
+  (1, 'Customer', 'Customer'), (2, 'Order', 'Order'), (3, 'InwardsRec', 'Inwards Receipt'),
+  (4, 'Packrun', 'Packrun');
+GO
+INSERT INTO [dbo].[FreightChargeType] ([FreightChargeTypeId], [FreightChargeTypeCode], [FreightChargeTypeDescription]) VALUES
+  (1, 'Normal', 'Normal'), (2, 'ReturntoGrower', 'Returnto Grower'), (3, 'StorageOnly', 'Storage Only');
+GO
+INSERT INTO [dbo].[FreightEdiExportFormat] ([FreightEdiExportFormatId], [FreightEdiExportFormatCode], [FreightEdiExportFormatDescription]) VALUES
+  (1, 'ZenroLorLogistics', 'Zenro Lor Logistics'), (2, 'Norrero', 'Norrero'), (4, 'Fme', 'Fme'),
+  (5, 'DalnoNexAuckland', 'Dalno Nex Auckland'), (6, 'DalnoNexChristchurch', 'Dalno Nex Christchurch'),
+  (7, 'AvOLoadout', 'Av O Loadout');
+GO
+INSERT INTO [dbo].[FreshPlatformReportFilterType] ([FreshPlatformReportFilterTypeId], [FreshPlatformReportFilterTypeDescription]) VALUES
+  (1, 'Packrun'), (2, 'Inwards Receipt');
+GO
+INSERT INTO [dbo].[FreshPlatformReportType] ([FreshPlatformReportTypeId], [FreshPlatformReportTypeDescription]) VALUES
+  (1, 'Reject Analysis'), (2, 'Inwards Receipt');
+GO
+INSERT INTO [dbo].[Functionality] ([FunctionalityId], [FunctionalityType]) VALUES
+  (1, 'Packout Report'), (2, 'Inventory'), (3, 'Ordering');
+GO
+INSERT INTO [dbo].[GardeLinExportRule] ([GardeLinExportRuleId], [GardeLinExportRuleCode], [GardeLinExportRuleDescription]) VALUES
+  (1, 'Prompt', 'Prompt'), (2, 'Always', 'Always'), (3, 'Never', 'Never');
+GO
+INSERT INTO [dbo].[GrowerCodeType] ([GrowerCodeTypeId], [GrowerCodeTypeCode], [GrowerCodeTypeDescription]) VALUES
+  (1, 'HPin', 'H Pin'), (2, 'SupplierModuleAlias', 'Supplier Module Alias');
+GO
+INSERT INTO [dbo].[HardwareCommsMethod] ([HardwareCommsMethodId], [HardWareCommsMethodCode]) VALUES
+  (1, 'Tcpip'), (2, 'Serial');
+GO
+INSERT INTO [dbo].[HardwareDataFormat] ([HardwareDataFormatId], [HardwareDataFormatCode]) VALUES
+  (1, 'EvrenexScale'), (2, 'PackingStationScale'), (3, 'BrasaZacale'), (4, 'EvvazoScale'), (5, 'IxvinixScale'),
+  (6, 'ElvalinScale'), (7, 'ANDScale');
+GO
+INSERT INTO [dbo].[InventoryImportFormat] ([InventoryImportFormatId], [InventoryImportFormatCode], [InventoryImportFormatDescription]) VALUES
+  (1, 'Burrotroni', 'Burrotronics Import'), (2, 'IntritecIm', 'Intritec Import'),
+  (3, 'AvoPlusLoa', 'Avo Plus Loadout');
+GO
+INSERT INTO [dbo].[InvoiceNumberFormat] ([InvoiceNumberFormatId], [InvoiceNumberFormatDescription]) VALUES
+  (1, 'Pooland Grower Number'), (2, 'Increment');
+GO
+INSERT INTO [dbo].[InvoiceType] ([InvoiceTypeId], [InvoiceTypeCode], [InvoiceTypeDescription]) VALUES
+  (1, 'SalesInvoice', 'Sales Invoice'), (2, 'SalesCredit', 'Sales Credit'),
+  (3, 'ServiceInvoice', 'Service Invoice'), (4, 'PurchaseOrder', 'Purchase Order'),
+  (5, 'SelfBilledPayment', 'Self Billed Payment'), (7, 'PurchaseOrderGroup', 'Purchase Order Group'),
+  (9, 'DebitNote', 'Debit Note'), (10, 'GrowerPayment', 'Grower Payment'),
+  (11, 'PaymentAdvice', 'Payment Advice'), (12, 'RestockingFee', 'Restocking Fee'),
+  (13, 'FreightCharge', 'Freight Charge'), (14, 'StatementInvoice', 'Statement Invoice'),
+  (15, 'LabourChargeInvoice', 'Labour Charge Invoice'), (16, 'LabourPayment', 'Labour Payment');
+GO
+INSERT INTO [dbo].[InwardReceiptCharacteristic] ([InwardReceiptCharacteristicId], [InwardReceiptCharacteristicDescription]) VALUES
+  (1, 'Grade'), (2, 'Variety'), (3, 'Supplier');
+GO
+INSERT INTO [dbo].[InwardsReceiptFileFormat] ([InwardsReceiptFileFormatId], [InwardsReceiptFileFormatDescription]) VALUES
+  (1, 'Fenlaria'), (2, 'Solla Rex'), (3, 'Dataphyll');
+GO
+INSERT INTO [dbo].[InwardsReceiptStatus] ([InwardsReceiptStatusId], [InwardsReceiptStatusCode], [InwardsReceiptStatusDescription]) VALUES
+  (1, 'Inbound', 'Inbound'), (2, 'Processing', 'Processing'), (3, 'Received', 'Received'),
+  (4, 'Temporary', 'Temporary'), (5, 'Stock', 'Stock'), (6, 'Open', 'Open');
+GO
+INSERT INTO [dbo].[InwardsReceiptType] ([InwardsReceiptTypeId], [InwardsReceiptTypeDescription]) VALUES
+  (1, 'From Facility'), (2, 'From Supplier'), (3, 'From Seed'), (7, 'Pallet'), (8, 'Import');
+GO
+INSERT INTO [dbo].[LabelledEnum] ([LabelledEnumId], [LabelledEnumCode], [LabelledEnumDescription]) VALUES
+  (1, 'UN', 'UN'), (2, 'LB', 'LB');
+GO
+INSERT INTO [dbo].[LabelTypeFormat] ([LabelTypeFormatId], [LabelTypeFormatDescription]) VALUES
+  (1, 'Standard Label'), (2, 'Preprinted Label'), (3, 'Fixed Label'), (4, 'Customer Label'), (5, 'Inner Label');
+GO
+INSERT INTO [dbo].[LabourPieceRateType] ([LabourPieceRateTypeId], [LabourPieceRateTypeCode]) VALUES
+  (1, 'Kg'), (2, 'Count'), (3, 'Pack');
+GO
+INSERT INTO [dbo].[LabourRoleOffset] ([LabourRoleOffsetId], [LabourRoleOffsetCode], [LabourRoleOffsetDescription]) VALUES
+  (1, 'All', 'All'), (2, 'None', 'None'), (3, 'Custom', 'Custom');
+GO
+INSERT INTO [dbo].[LabourTemplateType] ([LabourTemplateTypeId], [LabourTemplateTypeDescription]) VALUES
+  (1, 'Packrun'), (2, 'Rework Run');
+GO
+INSERT INTO [dbo].[LocationRoomDoorLocation] ([LocationRoomDoorLocationId], [LocationRoomDoorLocation]) VALUES
+  (1, 'Top'), (2, 'Bottom'), (3, 'Left'), (4, 'Right');
+GO
+INSERT INTO [dbo].[LocationRoomOrientation] ([LocationRoomOrientationId], [LocationRoomOrientationDescription]) VALUES
+  (0, 'Horizontal'), (1, 'Vertical');
+GO
+INSERT INTO [dbo].[LocationRowType] ([LocationRowTypeId], [LocationRowTypeDescription]) VALUES
+  (1, 'Standard'), (2, 'Racking');
+GO
+INSERT INTO [dbo].[LossType] ([LossTypeID], [LossTypeDescription]) VALUES
+  (1, 'Write Off'), (2, 'Deletion');
+GO
+INSERT INTO [dbo].[MarketStoreTaxInvoiceFormat] ([MarketStoreTaxInvoiceFormatId], [MarketStoreTaxInvoiceDescription]) VALUES
+  (1, 'Belra Nor');
+GO
+INSERT INTO [dbo].[MobileEntityType] ([MobileEntityTypeId], [MobileEntityTypeCode], [MobileEntityTypeDescription]) VALUES
+  (1, 'Order', 'Order'), (2, 'OrderLine', 'Order Line');
+GO
+INSERT INTO [dbo].[MyobARJobNumber] ([MyobARJobNumberId], [MyobARJobNumberDescription]) VALUES
+  (1, 'Supplier'), (2, 'Facility');
+GO
+INSERT INTO [dbo].[OfflineReceiptErrorAction] ([OfflineReceiptErrorActionId], [OfflineReceiptErrorActionDescription]) VALUES
+  (1, 'Move To New Receipt'), (2, 'Keep On Receipt'), (3, 'Remove Bin');
+GO
+INSERT INTO [dbo].[OfflineReceiptSyncStatus] ([OfflineReceiptSyncStatusId], [OfflineReceiptSyncStatusDescription]) VALUES
+  (1, 'Sync Unprocessed'), (2, 'Sync Processed'), (3, 'Sync Error');
+GO
+INSERT INTO [dbo].[OnlineBankingCodeVariableEnum] ([OnlineBankingCodeVariableEnumId], [OnlineBankingCodeVariableEnumCode], [OnlineBankingCodeVariableEnumDescription]) VALUES
+  (1, 'GrowerCode', 'Grower Code'), (2, 'GrowerName', 'Grower Name'),
+  (3, 'PaymentPoolCode', 'Payment Pool Code'), (4, 'PaymentPoolDescription', 'Payment Pool Description'),
+  (5, 'InvoiceNumber', 'Invoice Number');
+GO
+INSERT INTO [dbo].[OperationalCostObjectType] ([OperationalCostObjectTypeId], [OperationalCostObjectTypeCode], [OperationalCostObjectTypeDescription]) VALUES
+  (1, 'PurchaseOrder', 'Purchase Order'), (2, 'Despatch', 'Despatch'), (3, 'Packrun', 'Packrun'),
+  (4, 'Credit', 'Credit'), (5, 'PaymentAccount', 'Payment Account'), (6, 'Debit', 'Debit');
+GO
+INSERT INTO [dbo].[OrderImportFormat] ([OrderImportFormatId], [OrderImportFormatCode]) VALUES
+  (1, 'Brarovan');
+GO
+INSERT INTO [dbo].[OrderStatus] ([OrderStatusID], [OrderStatusDescription]) VALUES
+  (1, 'Current'), (2, 'Archived'), (3, 'Completed'), (4, 'Cancelled'), (5, 'Pending'), (6, 'Provisional');
+GO
+INSERT INTO [dbo].[OrderType] ([OrderTypeID], [OrderTypeDescription]) VALUES
+  (1, 'Sales Order'), (2, 'Transfer'), (3, 'Sale And Transfer'), (4, 'Packaging Transfer'),
+  (5, 'Seed Planting'), (11, 'Stock'), (12, 'Purchase'), (13, 'Internal'), (14, 'Colour Packing'),
+  (15, 'Return Order');
+GO
+INSERT INTO [dbo].[OrderUnitType] ([OrderUnitTypeID], [OrderUnitTypeCode]) VALUES
+  (1, 'Kg'), (2, 'Count'), (3, 'Trays'), (4, 'MixCount'), (8, 'Pallet'), (13, 'Both'), (14, 'TrayOrUnit');
+GO
+INSERT INTO [dbo].[PackagingMaterialReceiptStatus] ([PackagingMaterialReceiptStatusId], [PackagingMaterialReceiptStatusDescription]) VALUES
+  (2, 'Processed');
+GO
+INSERT INTO [dbo].[PackingMode] ([PackingModeId], [PackingModeCode], [PackingModeDescription]) VALUES
+  (1, 'PalletPacking', 'Pallet Packing'), (2, 'Unpalletised', 'Unpalletised');
+GO
+INSERT INTO [dbo].[PackoutReportFormat] ([PackoutReportFormatId], [PackoutReportFormatCode], [PackoutReportFormatDescription]) VALUES
+  (1, 'GardeVia', 'Garde Via'), (2, 'VeldeRix', 'Velde Rix'), (3, 'Lanlebex', 'Lanlebex'),
+  (4, 'EvtaLia', 'Evta Lia'), (5, 'ZennoTra', 'Zenno Tra'), (6, 'AutoCalculateWaste', 'Auto Calculate Waste'),
+  (7, 'Overpack', 'Overpack'), (8, 'DalvaTroStandard', 'Dalva Tro Standard'),
+  (9, 'DalvaTroIxrolio', 'Dalva Tro Ixrolio'), (10, 'DalvaTroDorviVia', 'Dalva Tro Dorvi Via'),
+  (11, 'DalvaTroBraronor', 'Dalva Tro Braronor'),
+  (12, 'AvocadoElviriaBrasaZaquash', 'Avocado Elviria Brasa Zaquash'), (13, 'FenmeBex', 'Fenme Bex'),
+  (14, 'BelraNor', 'Belra Nor'), (15, 'BrideVia', 'Bride Via'), (16, 'EvtaLiaNew', 'Evta Lia New'),
+  (17, 'Rice', 'Rice'), (18, 'BelraNorVic', 'Belra Nor Vic'), (19, 'AvocadoEvtaTor', 'Avocado Evta Tor'),
+  (20, 'NewZealandFruit', 'New Zealand Fruit'), (21, 'NormerixLiteSpreadsheet', 'Normerix Lite Spreadsheet'),
+  (22, 'CYNETEC', 'CYNETEC'), (23, 'FensaLinPackaging', 'Fensa Lin Packaging'), (24, 'BelneFen', 'Belne Fen'),
+  (25, 'BelvarexPackaging', 'Belvarex Packaging'), (26, 'DalvatroVelralin', 'Dalvatro Velralin'),
+  (27, 'ANT', 'ANT'), (28, 'ObvoToRun', 'Obvo To Run'), (29, 'EVRETO', 'EVRETO'), (30, 'ASP', 'ASP'),
+  (31, 'ANTComponents', 'ANT Components'), (32, 'GaltatiaFreshPack', 'Galtatia Fresh Pack'),
+  (33, 'DalvatroPalletGangReport', 'Dalvatro Pallet Gang Report');
+GO
+INSERT INTO [dbo].[PackrunCodeFormat] ([PackrunCodeFormatId], [PackrunCodeFormatCode], [PackrunCodeFormatDescription]) VALUES
+  (1, 'IsODateandSupplierCode', 'Is O Dateand Supplier Code'),
+  (2, 'GraderCodeandIncrement', 'Grader Codeand Increment'), (3, 'IncrementOnly', 'Increment Only'),
+  (4, 'SetManually', 'Set Manually'), (5, 'SupplierCodeAndModule', 'Supplier Code And Module');
+GO
+INSERT INTO [dbo].[PackrunCreationFrequency] ([PackrunCreationFrequencyId], [PackrunCreationFrequencyDescription]) VALUES
+  (1, 'Daily');
+GO
+INSERT INTO [dbo].[PackrunPaymentType] ([PackrunPaymentTypeId], [PackrunPaymentTypeCode], [PackrunPaymentTypeDescription]) VALUES
+  (1, 'PaybyPacke', 'Payby Packed'), (2, 'PaybyTippe', 'Payby Tipped');
+GO
+INSERT INTO [dbo].[PackrunProcessingType] ([PackrunProcessingTypeId], [PackrunProcessingTypeCode], [PackrunProcessingTypeDescription]) VALUES
+  (2, 'Packed', 'Packed'), (5, 'Tipped', 'Tipped');
+GO
+INSERT INTO [dbo].[PackrunStatus] ([PackrunStatusID], [PackrunStatusDescription]) VALUES
+  (1, 'Open'), (2, 'Completed'), (3, 'Pending');
+GO
+INSERT INTO [dbo].[PackStatus] ([PackStatusID], [PackStatusDescription]) VALUES
+  (1, 'Packed'), (2, 'In Pallet'), (3, 'Credit Deleted'), (4, 'Deleted'), (5, 'Re Tipped'), (6, 'Write Off'),
+  (7, 'Tipped'), (8, 'In Transit'), (9, 'Downgraded'), (10, 'Wasted'), (11, 'Allocated To Despatch'),
+  (12, 'Allocated Packrun'), (13, 'Inbound'), (14, 'Returned'), (15, 'Proposed'), (16, 'Issued'),
+  (20, 'Despatched In Progress'), (21, 'Packed And Sold'), (22, 'Provisional');
+GO
+INSERT INTO [dbo].[PalletCardType] ([PalletCardTypeId], [PalletCardTypeCode], [PalletCardTypeDescription]) VALUES
+  (1, 'TempPalletCard', 'Temp Pallet Card'), (2, 'FullPalletCard', 'Full Pallet Card'),
+  (3, 'SsccPalletCard', 'Sscc Pallet Card'), (4, 'InwardsPalletCa', 'Inwards Pallet Card'),
+  (5, 'BinCard', 'Bin Card'), (6, 'InwardsTabletPa', 'Inwards Tablet Pallet Card');
+GO
+INSERT INTO [dbo].[PalletiseMode] ([PalletiseModeId], [PalletiseModeCode], [PalletiseModeDescription]) VALUES
+  (1, 'Auto', 'Auto'), (2, 'Manual', 'Manual'), (3, 'ManualAuto', 'Manual Auto');
+GO
+INSERT INTO [dbo].[PalletStatus] ([PalletStatusID], [PalletStatusDescription]) VALUES
+  (1, 'Instore'), (2, 'Despatched'), (3, 'Deleted'), (4, 'Tipped'), (5, 'In Transit'), (6, 'Write Off'),
+  (7, 'Packed'), (8, 'Allocated'), (9, 'Tipping'), (10, 'Allocated Packrun'), (11, 'Inbound'),
+  (12, 'Returned Dock Door'), (14, 'Proposed'), (15, 'Issued'), (17, 'Partial Dispatched'),
+  (22, 'Despatched In Progress'), (23, 'Despatch Baled'), (24, 'Awaiting Shipping Info');
+GO
+INSERT INTO [dbo].[PaymentLevel] ([PaymentLevelId], [PaymentLevelCode], [PaymentLevelDescription]) VALUES
+  (1, 'Supplier', 'Supplier'), (2, 'SupplierModule', 'Supplier Module'), (3, 'Packrun', 'Packrun');
+GO
+INSERT INTO [dbo].[PaymentMethod] ([PaymentMethodID], [PaymentMethodDescription]) VALUES
+  (1, 'Count'), (2, 'Kg'), (3, 'Unit'), (4, 'Tonnes'), (5, 'Quantity Weight'), (6, 'Unit Packing'),
+  (7, 'Packrun Packing');
+GO
+INSERT INTO [dbo].[PaymentPoolCostMode] ([PaymentPoolCostModeId], [PaymentPoolCostModeDescription]) VALUES
+  (1, 'Pooled Cost'), (2, 'Non Pooled Cost'), (3, 'Shared Pooled Cost');
+GO
+INSERT INTO [dbo].[PaymentPoolPivotOption] ([PaymentPoolPivotOptionId], [PaymentPoolPivotOptionDescription]) VALUES
+  (1, 'Growing Region'), (2, 'Variety'), (3, 'Grade'), (4, 'Handling Unit'), (5, 'Product Size'),
+  (6, 'Product Group'), (7, 'Payment Type'), (8, 'Supplier'), (9, 'Supplier Module'), (10, 'Planting'),
+  (11, 'Sub Variety'), (12, 'Level'), (13, 'Packrun'), (14, 'Pallet Type');
+GO
+INSERT INTO [dbo].[PaymentRunStatus] ([PaymentRunStatusID], [PaymentRunStatusDescription]) VALUES
+  (1, 'Current'), (2, 'Awaiting Processing'), (3, 'Processed'), (4, 'Future'), (5, 'Finalised');
+GO
+INSERT INTO [dbo].[PaymentStatus] ([PaymentStatusId], [PaymentStatusCode], [PaymentStatusDescription]) VALUES
+  (1, 'Unprocessed', 'Unprocessed'), (2, 'Processed', 'Processed'), (3, 'Approved', 'Approved');
+GO
+INSERT INTO [dbo].[PaymentType] ([PaymentTypeId], [PaymentTypeCode], [PaymentTypeDescription]) VALUES
+  (1, 'BinAdvance', 'Bin Advance'), (2, 'Progress', 'Progress'), (3, 'WeightedAverage', 'Weighted Average'),
+  (4, 'PriceAverage', 'Price Average');
+GO
+INSERT INTO [dbo].[PayrollExportFormat] ([PayrollExportFormatId], [PayrollExportFormatCode], [PayrollExportFormatDescription]) VALUES
+  (1, 'Montage', 'Montage'), (2, 'Zambion', 'Zambion'), (3, 'AgriSmart', 'Agri Smart');
+GO
+INSERT INTO [dbo].[PlantingStatus] ([PlantingStatusId], [PlantingStatusDescription]) VALUES
+  (1, 'Open'), (2, 'Closed');
+GO
+INSERT INTO [dbo].[PortalInventoryFormat] ([PortalInventoryFormatId], [PortalInventoryFormatDescription]) VALUES
+  (1, 'Standard'), (2, 'Calsa Vel');
+GO
+INSERT INTO [dbo].[PricingPeriodType] ([PricingPeriodTypeId], [PricingPeriodTypeCode], [PricingPeriodTypeDescription]) VALUES
+  (1, 'Customer', 'Customer'), (2, 'Supplier', 'Supplier'), (3, 'Day', 'Day');
+GO
+INSERT INTO [dbo].[PrinterType] ([PrinterTypeId], [PrinterTypeCode], [PrinterTypeDescription]) VALUES
+  (1, 'Driver', 'Driver'), (2, 'Cloud', 'Cloud'), (3, 'iStar_Local', 'i Star_Local'),
+  (4, 'EvdaNia', 'Evda Nia');
+GO
+INSERT INTO [dbo].[PrintingAreaCustomDisplayModeMappingFieldName] ([PrintingAreaCustomDisplayModeMappingFieldNameId], [FieldName]) VALUES
+  (1, 'Product Code'), (2, 'Product Description'), (3, 'Produce Code'), (4, 'Produce Description'),
+  (5, 'Variety Code'), (6, 'Variety Description'), (7, 'Product Size Code'), (8, 'Product Size Description'),
+  (9, 'Handling Unit Code'), (10, 'Handling Unit Description'), (11, 'Grade Code'), (12, 'Grade Description'),
+  (13, 'Brand Code'), (14, 'Brand Description'), (15, 'Product Colour Code'),
+  (16, 'Product Colour Description'), (17, 'Pack Type Code'), (18, 'Pack Type Description'),
+  (19, 'External Code'), (20, 'External Bar Code'), (21, 'Fruit Label Code'), (22, 'Fruit Label Description'),
+  (23, 'Growing Method Code'), (24, 'Growing Method Description'), (25, 'Picking Method Code'),
+  (26, 'Picking Method Description'), (27, 'Product Weight'), (28, 'Product Tce'),
+  (29, 'Product Unit Equivalent'), (30, 'Product Large Text'), (31, 'Export Label Code'),
+  (32, 'Product Group Code'), (33, 'Product Group Description'), (34, 'Label Product Text'),
+  (35, 'Country Of Origin Code'), (36, 'Country Of Origin Description'), (37, 'Product Of'),
+  (38, 'Custom Label Text'), (39, 'Fruit Per Pack'), (40, 'Target Crates'), (41, 'Palletised Packs'),
+  (42, 'All Packed Units');
+GO
+INSERT INTO [dbo].[PrintingAreaDisplayMode] ([PrintingAreaDisplayModeId], [PrintingAreaDisplayModeCode], [PrintingAreaDisplayModeDescription]) VALUES
+  (1, 'CardView', 'Card View'), (2, 'CountSizeOnly', 'Count Size Only'),
+  (3, 'ProduceImageView', 'Produce Image View'), (4, 'PackTypeView', 'Pack Type View'),
+  (5, 'ProduceImageDataView', 'Produce Image Data View'), (6, 'MarketDataView', 'Market Data View'),
+  (7, 'CardMultiView', 'Card Multi View'), (8, 'SizeGradeandBrandVie', 'Size Gradeand Brand View'),
+  (9, 'GenericAttributes', 'Generic Attributes'), (99, 'Custom', 'Custom');
+GO
+INSERT INTO [dbo].[PrintingAreaTileSize] ([PrintingAreaTileSizeId], [PrintingAreaTileSizeCode], [PrintingAreaTileSizeDescription]) VALUES
+  (1, 'Standard', 'Standard'), (2, 'Large', 'Large');
+GO
+INSERT INTO [dbo].[ProcessParentType] ([ProcessParentTypeId], [ProcessParentTypeCode], [ProcessParentTypeDescription]) VALUES
+  (1, 'PalletLine', 'Pallet Line');
+GO
+INSERT INTO [dbo].[ProcessStatus] ([ProcessStatusId], [ProcessStatusCode], [ProcessStatusDescription]) VALUES
+  (1, 'Queued', 'Queued'), (2, 'InProgress', 'In Progress');
+GO
+INSERT INTO [dbo].[ProcessType] ([ProcessTypeId], [ProcessTypeCode], [ProcessTypeDescription]) VALUES
+  (1, 'RecalculateStoredCosts', 'Recalculate Stored Costs');
+GO
+INSERT INTO [dbo].[ProductCodeAttribute] ([ProductCodeAttributeId], [ProductCodeAttributeDescription]) VALUES
+  (1, 'Produce'), (2, 'Variety'), (3, 'Product Colour'), (4, 'Picking Method'), (5, 'Grade'),
+  (6, 'Product Size'), (7, 'Order Size'), (8, 'Order Variety'), (9, 'Handling Unit'), (10, 'Pack Type'),
+  (11, 'Brand'), (12, 'Growing Method'), (13, 'Free Text');
+GO
+INSERT INTO [dbo].[ProductCodeAttributeType] ([ProductCodeAttributeTypeId], [ProductCodeAttributeTypeDescription]) VALUES
+  (1, 'Code'), (2, 'Description');
+GO
+INSERT INTO [dbo].[ProductCodeFieldType] ([ProductCodeFieldTypeId], [ProductCodeFieldTypeDescription]) VALUES
+  (1, 'Product Code'), (2, 'Product Description');
+GO
+INSERT INTO [dbo].[ProductCodeProductType] ([ProductCodeProductTypeId], [ProductCodeProductTypeDescription]) VALUES
+  (1, 'Outwards Product'), (2, 'Inwards Product');
+GO
+INSERT INTO [dbo].[ProductIssueType] ([ProductIssueTypeId], [ProductIssueTypeCode], [ProductIssueTypeDescription]) VALUES
+  (1, 'SeedIssue', 'Seed Issue'), (2, 'PlantingIssue', 'Planting Issue');
+GO
+INSERT INTO [dbo].[ProductPricingDate] ([ProductPricingDateId], [ProductPricingDateCode], [ProductPricingDateDescription]) VALUES
+  (1, 'RequiredBy', 'Required By Date'), (2, 'OrderDate', 'Order Date');
+GO
+INSERT INTO [dbo].[ProductRelationType] ([ProductRelationTypeId], [Description]) VALUES
+  (1, 'None'), (2, 'Sub Product'), (3, 'Parent Product');
+GO
+INSERT INTO [dbo].[ProductStatus] ([ProductStatusId], [ProductStatusCode], [ProductStatusDescription]) VALUES
+  (1, 'AwaitingRe', 'Awaiting Receipt'), (2, 'Received', 'Received'), (3, 'Tipped', 'Tipped'),
+  (4, 'Deleted', 'Deleted');
+GO
+INSERT INTO [dbo].[ProrateChargeMethod] ([ProrateChargeMethodId], [ProrateChargeMethodCode], [ProrateChargeMethodDescription]) VALUES
+  (1, 'Perkg', 'Perkg'), (2, 'PerUnit', 'Per Unit');
+GO
+INSERT INTO [dbo].[PurchaseOrderImportType] ([PurchaseOrderImportTypeId], [Description]) VALUES
+  (1, 'B2be'), (2, 'True Commerce'), (3, 'Prila Vik');
+GO
+INSERT INTO [dbo].[ReworkResult] ([ReworkResultId], [ReworkResultDescription]) VALUES
+  (-1, 'Unprocessed'), (1, 'Wasted'), (2, 'Downgraded'), (3, 'Unchanged'), (5, 'Transfer Pack');
+GO
+INSERT INTO [dbo].[SalesInvoiceFileImportFormat] ([SalesInvoiceFileImportFormatId], [SalesInvoiceFileImportFormatCode]) VALUES
+  (1, 'Mg');
+GO
+INSERT INTO [dbo].[SalesModifier] ([SalesModifierId], [SalesModifierCode], [SalesModifierDescription]) VALUES
+  (1, 'PerUnit', 'Per Unit'), (2, 'Percentage', 'Percentage');
+GO
+INSERT INTO [dbo].[ServiceInvoiceServiceType] ([ServiceInvoiceServiceTypeId], [ServiceInvoiceServiceTypeCode], [ServiceInvoiceServiceTypeDescription]) VALUES
+  (1001, 'Freight', 'Freight');
+GO
+INSERT INTO [dbo].[ServiceInvoiceStatus] ([ServiceInvoiceStatusId], [ServiceInvoiceStatusCode], [ServiceInvoiceStatusDescription]) VALUES
+  (1, 'Open', 'Open'), (2, 'Finalised', 'Finalised');
+GO
+INSERT INTO [dbo].[ServiceInvoiceType] ([ServiceInvoiceTypeId], [ServiceInvoiceTypeCode], [ServiceInvoiceTypeDescription]) VALUES
+  (1, 'ServiceInv', 'Service Invoice'), (2, 'InwardsInv', 'Inwards Invoice'),
+  (1000, 'PackrunInv', 'Packrun Invoice'), (2000, 'DailyCharg', 'Daily Charge Invoice');
+GO
+INSERT INTO [dbo].[SohEdiExportFormat] ([SohEdiExportFormatId], [EdiExportFormatDescription]) VALUES
+  (1, 'Syvi Vik'), (2, 'Syvi Vikwith Count');
+GO
+INSERT INTO [dbo].[SubsidyType] ([SubsidyTypeId], [SubsidyTypeCode], [SubsidyTypeDescription]) VALUES
+  (1, 'Planting', 'Planting'), (2, 'InwardsReceipt', 'Inwards Receipt'), (3, 'Packrun', 'Packrun');
+GO
+INSERT INTO [dbo].[TagType] ([TagTypeId], [TagTypeCode], [TagTypeDescription]) VALUES
+  (1, 'PackagingTag', 'Packaging Tag'), (2, 'ProductTag', 'Product Tag');
+GO
+INSERT INTO [dbo].[TransType] ([TransTypeId], [TransTypeCode], [TransTypeDescription]) VALUES
+  (1, 'BinCreatio', 'Bin Creation'), (2, 'BinDeletio', 'Bin Deletion'), (3, 'BinReceipt', 'Bin Receipt'),
+  (4, 'BinTipped', 'Bin Tipped'), (6, 'BinAmendme', 'Bin Amendment'), (9, 'BinTransfe', 'Bin Transfer'),
+  (10, 'ReceiptCre', 'Receipt Creation'), (11, 'ReceiptAme', 'Receipt Amendment'),
+  (12, 'ReceiptDel', 'Receipt Deletion'), (13, 'UnReceiptB', 'Un Receipt Bin'), (14, 'UnTipBin', 'Un Tip Bin'),
+  (15, 'PackCreati', 'Pack Creation'), (16, 'PackActiva', 'Pack Activation'),
+  (17, 'PalletCrea', 'Pallet Creation'), (18, 'PackPallet', 'Pack Palletise'),
+  (19, 'PackUnPall', 'Pack Un Palletise'), (20, 'ReTipPack', 'Re Tip Pack'),
+  (21, 'PackDespat', 'Pack Despatch'), (22, 'PackUnDesp', 'Pack Un Despatch'),
+  (23, 'DespatchCr', 'Despatch Create'), (24, 'DespatchAm', 'Despatch Amend'),
+  (25, 'DespatchDe', 'Despatch Delete'), (26, 'PackWriteO', 'Pack Write Off'),
+  (27, 'PackDelete', 'Pack Delete'), (28, 'PackRework', 'Pack Rework'), (29, 'PalletDesp', 'Pallet Despatch'),
+  (30, 'PalletDele', 'Pallet Delete'), (31, 'PackDespat', 'Pack Despatch Amend'),
+  (32, 'PackReturn', 'Pack Return'), (33, 'PalletUnDe', 'Pallet Un Despatch'), (34, 'UnTipPack', 'Un Tip Pack'),
+  (35, 'TipPack', 'Tip Pack'), (36, 'AllowMixed', 'Allow Mixed Material'), (37, 'LocatePall', 'Locate Pallet'),
+  (38, 'CreditNote', 'Credit Note Creation'), (39, 'CreditNote', 'Credit Note Deletion'),
+  (40, 'ReworkPack', 'Rework Pack'), (41, 'UnReworkPa', 'Un Rework Pack'),
+  (42, 'PackDateRe', 'Pack Date Rework'), (43, 'PalletWrit', 'Pallet Write Off'),
+  (44, 'PalletActi', 'Pallet Activated'), (45, 'TruckLoad', 'Truck Load'),
+  (46, 'InwardsRec', 'Inwards Receipt Adjustment'), (47, 'PackagingM', 'Packaging Material Receipt Adjustment'),
+  (48, 'DespatchAd', 'Despatch Adjustment'), (49, 'PalletiseP', 'Palletise Packs Adjustment'),
+  (50, 'BulkPallet', 'Bulk Palletisation Adjustment'), (51, 'BulkCalcul', 'Bulk Calculate Adjustment'),
+  (52, 'ManualAdju', 'Manual Adjustment'), (53, 'CreditPall', 'Credit Pallet Creation'),
+  (54, 'RemoveCred', 'Remove Credit Pack'), (55, 'PackAdjust', 'Pack Adjustment'),
+  (56, 'AddMarketH', 'Add Market Hold'), (57, 'RemoveMark', 'Remove Market Hold'),
+  (58, 'PalletType', 'Pallet Type Rework'), (59, 'DeletePack', 'Delete Packs Adjustment'),
+  (60, 'WriteOffPa', 'Write Off Packs Adjustment'), (61, 'PalletDesp', 'Pallet Despatch Allocation'),
+  (62, 'PalletDesp', 'Pallet Despatch Unallocation'), (63, 'TipAdjustm', 'Tip Adjustment'),
+  (64, 'UpdatePick', 'Update Picker'), (65, 'PayrollExp', 'Payroll Export'),
+  (66, 'ChangePall', 'Change Pallet Temperature'), (67, 'FieldPackQ', 'Field Pack Quality Update'),
+  (68, 'PackPickRa', 'Pack Pick Rate Update'), (69, 'SetPalletI', 'Set Pallet Indicator'),
+  (70, 'RemovePall', 'Remove Pallet Indicator'), (71, 'RemovePall', 'Remove Pallet Temperature'),
+  (72, 'AdjustPall', 'Adjust Pallet Weight'), (73, 'PartPallet', 'Part Pallet Dispatch'),
+  (74, 'AddToPalle', 'Add To Pallet Treatment'), (75, 'RemoveFrom', 'Remove From Pallet Treatment'),
+  (76, 'DeletePall', 'Delete Pallet Treatment'), (77, 'AdjustPall', 'Adjust Pallet Net Weight'),
+  (78, 'SeedBatchA', 'Seed Batch Adjustment'), (79, 'PalletPack', 'Pallet Packrun Allocation'),
+  (80, 'PalletPack', 'Pallet Packrun Unallocation'), (81, 'CompleteRe', 'Complete Receipt'),
+  (82, 'CompleteIn', 'Complete Inventory Create'), (83, 'ReceiveInw', 'Receive Inwards Reciept'),
+  (84, 'InwardsPal', 'Inwards Pallet Return'), (85, 'InwardsPac', 'Inwards Pack Return'),
+  (86, 'TruckUnloa', 'Truck Unload'), (87, 'PackAdjust', 'Pack Adjust Planting');
+GO
+INSERT INTO [dbo].[TruckLoadReportFormat] ([TruckLoadReportFormatId], [TruckLoadReportFormatCode], [TruckLoadReportFormatDescription]) VALUES
+  (1, 'DefaultFormat', 'Default Format'), (2, 'NorreroManifest', 'Norrero Manifest');
+GO
+INSERT INTO [dbo].[UnitOfMeasure] ([UnitOfMeasureId], [UnitOfMeasureCode], [UnitOfMeasureDescription]) VALUES
+  (1, 'Kgs', 'Kgs'), (2, 'Unit', 'Unit'), (3, 'Bin', 'Bin'), (4, 'Tonnes', 'Tonnes');
+GO

@@ -1,0 +1,3 @@
+/* MODULE: Database */
+GO
+--v1.0

@@ -1,0 +1,64 @@
+Imports DorleZa.BusinessObjects
+Imports Torvovia.Core
+Imports Torvovia.Interfaces
+Imports Xunit
+
+''' <summary>
+''' The DorleZa module against a database: the SQL Server stand-in that scripts/test starts (127.0.0.1:1433),
+''' on a new catalog, installed after Core's the way the program's start and the data service do it.
+''' </summary>
+Public Class DorleZaDatabaseTests
+
+    Private Shared ReadOnly _app As CoreApplication = New CoreApplication(
+        $"Data Source=127.0.0.1,1433;Initial Catalog=DorleZaTest{Guid.NewGuid().ToString("N").Substring(0, 8)};User ID=sa;Password=sa", False)
+
+    <Fact>
+    Public Sub TheModuleInstallsTheBusinessTablesOnceAndItsObjectsSaveAndReadBack()
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, DorleZaApplication.InstallAndRegister(_app.SysArgs).Result)
+        DorleZa.ApplicationLogic.NotificationHandlers.NotificationRegistry.Register(_app)
+        _app.SysArgs.AppUserId = 1
+        Dim db = CType(_app.SysArgs, IDalvaVanbase).Db
+        Assert.True(Torvovia.Core.Data.SQLServerClient.TableExists(db, Pallet.TABLE_NAME))
+        Dim statuses As Integer = New PalletStatus(_app.SysArgs).ListAsDataTable().Rows.Count
+        Assert.True(statuses > 0)
+
+        ' A second start finds the tables and leaves them as they are.
+        Dim again As New DorleZaApplication(_app.SysArgs)
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, again.InstallDatabaseIfNotExists().Result)
+        Assert.Equal(statuses, New PalletStatus(_app.SysArgs).ListAsDataTable().Rows.Count)
+
+        Dim site = CType(_app.SysArgs.RadAppController.GetDataObject(DorleZaApplication.MODULE_KEY, NameOf(Facility)), Facility)
+        site.FacilityCode = "PH1"
+        site.FacilityDescription = "Packhouse One"
+        Dim saved As IMethodResult = site.SaveRecord()
+        Assert.True(saved.Result = IMethodResult.MethodResultStatus.Success, saved.ErrorMessage & saved.ToValidationString())
+
+        Dim payRun As New PaymentRun(_app.SysArgs) With {.PaymentRunNumber = "PR1"}
+        saved = payRun.SaveRecord()
+        Assert.True(saved.Result = IMethodResult.MethodResultStatus.Success, saved.ErrorMessage & saved.ToValidationString())
+
+        Dim run = CType(_app.SysArgs.RadAppController.GetDataObject(DorleZaApplication.MODULE_KEY, NameOf(Packrun)), Packrun)
+        run.FacilityId = CInt(site.ID)
+        run.PaymentRunId = CInt(payRun.ID)
+        saved = run.SaveRecord()
+        Assert.True(saved.Result = IMethodResult.MethodResultStatus.Success, saved.ErrorMessage & saved.ToValidationString())
+
+        ' A pallet on it, made the way the packing line makes one: a number from the facility's packer.
+        Dim packer As New Packer(_app.SysArgs) With {.PackerCode = "P1", .PackerDescription = "Line One", .PackerPackingCode = "12",
+            .NextUniquePackNumber = 1, .NextUniquePalletNumber = 1, .BatchCreationRuleId = BatchCreationRule.BatchCreationRuleIndex.BatchPerPlanting}
+        saved = packer.SaveRecord()
+        Assert.True(saved.Result = IMethodResult.MethodResultStatus.Success, saved.ErrorMessage & saved.ToValidationString())
+        site.PackerId = CInt(packer.ID)
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, site.SaveRecord().Result)
+        Dim errMsg As String = ""
+        Dim palletId As Integer
+        Dim newPallet = CType(_app.SysArgs.RadAppController.GetDataObject(DorleZaApplication.MODULE_KEY, NameOf(Pallet)), Pallet)
+        Assert.True(newPallet.CreateNewPallet(-1, errMsg, palletId, facilityId:=CInt(site.ID)), errMsg)
+
+        Dim reread As New Pallet(_app.SysArgs)
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, reread.OpenRecord(palletId).Result)
+        Assert.Equal("120000001", reread.PalletNumber)
+        Assert.Equal("PH1", reread.Facility.FacilityCode)
+    End Sub
+
+End Class

@@ -109,4 +109,44 @@ Public Class FtpProcessTests
         Assert.StartsWith($"Error uploading file [{Path.Combine(folder, "INV9.csv")}]", errors(0).Details)
     End Sub
 
+    <Fact>
+    Public Sub ADueDownloadWhoseListingIsRefusedLogsAnErrorMovesOnAndTheNextDueDownloadStillRuns()
+        ' Saved first, so listed and run first.
+        Dim badServer As New MiniFtpServer("secret")
+        File.WriteAllText(Path.Combine(badServer.Folder, "DLV7.dat"), "kept")
+        Dim bad As FtpAccess = SaveAccess(FtpAccessDirection.FtpAccessDirectionIndex.Down, badServer.Url, "wrong", "dlv*", NewFolder(), Date.Now.AddMinutes(-5))
+        Dim goodServer As New MiniFtpServer("secret")
+        File.WriteAllText(Path.Combine(goodServer.Folder, "DLV8.dat"), "delivery")
+        Dim goodFolder As String = NewFolder()
+        Dim good As FtpAccess = SaveAccess(FtpAccessDirection.FtpAccessDirectionIndex.Down, goodServer.Url, "secret", "dlv*", goodFolder, Date.Now.AddMinutes(-5))
+
+        Call New FtpFactory(_app.SysArgs).Process()
+
+        Dim errors = New FtpAccessLog(_app.SysArgs).ListAsFtpAccessLogsByFtpAccessId(bad.Id).Where(Function(l) l.FtpAccessLogTypeId = FtpAccessLogType.FtpAccessLogTypeIndex.Error).ToList()
+        Assert.Single(errors)
+        Assert.StartsWith($"Error listing [{badServer.Url}]", errors(0).Details)
+        Assert.Contains("530", errors(0).Details)
+        Assert.Equal({"DLV7.dat"}, Names(badServer.Folder))
+        Assert.Equal({"DLV8.dat"}, Names(goodFolder))
+        For Each access In {bad, good}
+            Dim again As New FtpAccess(_app.SysArgs)
+            again.OpenRecord(access.Id)
+            Assert.True(again.NextRun > Date.Now.AddHours(23), $"NextRun {again.NextRun:o}")
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ADownloadWithTheStarPatternFetchesEveryFile()
+        Dim server As New MiniFtpServer("secret")
+        File.WriteAllText(Path.Combine(server.Folder, "DLV1.dat"), "delivery")
+        File.WriteAllText(Path.Combine(server.Folder, "readme.txt"), "notes")
+        Dim folder As String = NewFolder()
+        Dim access As FtpAccess = SaveAccess(FtpAccessDirection.FtpAccessDirectionIndex.Down, server.Url, "secret", "*", folder, Date.Now.AddDays(1))
+
+        Call New FtpFactory(_app.SysArgs).Process(access.Id)
+
+        Assert.Equal({"DLV1.dat", "readme.txt"}, Names(folder))
+        Assert.Empty(Names(server.Folder))
+    End Sub
+
 End Class

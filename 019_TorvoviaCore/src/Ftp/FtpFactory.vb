@@ -172,9 +172,15 @@ Namespace Ftp
                 LogError(ftpAccessId, $"Destination folder does not exist: [{localPath}].")
                 Exit Sub
             End If
-            ' Listing errors are not caught here. They propagate out of RunDownloadProcesses and
-            ' stop the remaining jobs.
-            Dim fileInstructions = GetListOfFilesFromFtpFolder(url, filePattern, credentials)
+            ' A listing error (such as a 530 for a wrong password) is logged against this job,
+            ' which then ends; RunDownloadProcesses still moves its next run on and goes on.
+            Dim fileInstructions As List(Of DownloadFileInstruction)
+            Try
+                fileInstructions = GetListOfFilesFromFtpFolder(url, filePattern, credentials)
+            Catch ex As Exception
+                LogError(ftpAccessId, $"Error listing [{url}]:{ex.Message}.")
+                Exit Sub
+            End Try
             If fileInstructions.Count = 0 Then
                 LogInfo(ftpAccessId, "No files to download.")
                 Exit Sub
@@ -371,6 +377,7 @@ Namespace Ftp
                                         If dm.Prefix.Length > 0 And dm.Suffix.Length > 0 Then
                                             matches = filename.ToUpper.StartsWith(dm.Prefix) And filename.ToUpper.EndsWith(dm.Suffix)
                                         Else
+                                            matches = True ' "*" has neither prefix nor suffix and matches every file
                                             If dm.Prefix.Length > 0 Then
                                                 matches = filename.ToUpper.StartsWith(dm.Prefix)
                                             End If

@@ -493,9 +493,9 @@ Public Class ReportDataFactory
                                                      ByVal args As AppLogReportCriteriaArguments) As System.Data.DataTable
 
     Dim returnTable As System.Data.DataTable
-    ' This is the fixed column list of the report. Filters on AppLogID, AppUserId or IsFlagged
-    ' still apply through the WHERE text.
-    Dim sqlStringArgs As String = "SELECT CreatedDateTime, AppLogType, AppLogKey, AppUserName, ExecutionTimeSeconds, AppLogMessage FROM Core.vw_AppLog"
+    ' This is the fixed column list of the report. Filters on AppLogID or AppUserId still apply
+    ' through the WHERE text.
+    Dim sqlStringArgs As String = "SELECT CreatedDateTime, AppLogType, AppLogKey, AppUserName, ExecutionTimeSeconds, IsFlagged, AppLogMessage FROM Core.vw_AppLog"
     Dim sortString As String = ""
     Dim fieldListString As String = ""
     Dim whereString As String = Data.CreateWhereFromArrayList(args)

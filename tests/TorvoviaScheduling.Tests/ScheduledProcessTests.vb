@@ -144,7 +144,7 @@ Public Class ScheduledProcessTests
     Public Sub ADueReportSubscriptionWritesItsReportAsCsvIntoItsDeliveryFolder()
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "sched" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(folder)
-        AppLog.WriteAppLog(_app.SysArgs, "Test", "ScheduledReportKey", "written before the run", 1.5, False)
+        AppLog.WriteAppLog(_app.SysArgs, "Test", "ScheduledReportKey", "written before the run", 1.5, True)
         Dim schedule As ScheduleProcess = SaveDueAppLogSubscription("App log to a folder", Sub(output)
                                                                                           output.DeliveryMethodId = Constants.DeliveryMethodIndex.FileSystem
                                                                                           output.DeliveryPath = folder
@@ -157,7 +157,8 @@ Public Class ScheduledProcessTests
         Assert.Equal({"Process completed"}, logs.Select(Function(l) l.Information))
         Dim csv As String = IO.File.ReadAllText(IO.Path.Combine(folder, "applog.csv"))
         Assert.StartsWith("App Log Report", csv)
-        Assert.Contains("ScheduledReportKey", csv)
+        ' The row was written flagged, and the report's Is Flagged column (last) says so.
+        Assert.EndsWith(",True", csv.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries).Single(Function(l) l.Contains(",ScheduledReportKey,")))
     End Sub
 
     <Fact>

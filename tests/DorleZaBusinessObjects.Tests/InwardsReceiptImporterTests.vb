@@ -34,6 +34,7 @@ Public Class InwardsReceiptImporterTests
         importer.Init(1, 1)
 
         importer.ImportFile(fileName)
+        File.Delete(fileName)
 
         ' Nothing in the new catalog matches, so the import stops at the check, naming what it read:
         ' each product code once (a number as the cell holds it), each pallet type by its first letter.
@@ -54,6 +55,7 @@ Public Class InwardsReceiptImporterTests
         AddHandler importer.ImportError, Sub(result) errors.Add(result)
 
         importer.ImportFile(fileName)
+        File.Delete(fileName)
 
         Assert.Equal(IMethodResult.MethodResultStatus.Failed, Assert.Single(errors).Result)
         Assert.Equal("The selected file does not contain a sheet called ZSHIP_CM", errors(0).ErrorMessage)

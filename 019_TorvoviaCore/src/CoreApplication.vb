@@ -1439,9 +1439,9 @@ Partial Public Class CoreApplication
                 isNew = True
             Else
                 isNew = False
-                ' Apostrophes are doubled for the DataTable filter, so O'Brien becomes
-                ' LogonName='O''Brien'.
-                Dim records() = dtAppUser.Select(String.Format("LogonName='{0}'", Replace(ldapPrincipal.SamAccountName, "'", "''")))
+                ' The listing holds each user's id and name, not its logon name: the user just
+                ' opened by logon name is found by its id.
+                Dim records() = dtAppUser.Select(String.Format("AppUserId={0}", MyUser.ID))
                 If records.Length > 0 Then
                     records(0)("delete") = False
                 End If

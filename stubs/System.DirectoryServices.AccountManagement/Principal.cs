@@ -1,6 +1,8 @@
 // Stand-in for .NET Framework's System.DirectoryServices.AccountManagement, which Mono lacks:
 // the user and group principals that the parts call, read from directory search results.
 using System.Collections;
+using System.Collections.Generic;
+using System.Linq;
 
 namespace System.DirectoryServices.AccountManagement
 {
@@ -96,8 +98,14 @@ namespace System.DirectoryServices.AccountManagement
         /// The primary group (normally Domain Users) is held by primaryGroupID, not by membership, and is not listed.</summary>
         public PrincipalSearchResult<Principal> GetAuthorizationGroups()
         {
-            return Context.Search("(&" + GroupFilter + "(groupType:1.2.840.113556.1.4.803:=2147483648)(member:1.2.840.113556.1.4.1941:="
-                + PrincipalContext.Escape(DistinguishedName) + "))", true, false);
+            // Followed here a level a search: a directory other than Active Directory lacks its in-chain matching rule (1.2.840.113556.1.4.1941).
+            List<Principal> groups = new List<Principal>();
+            List<string> members = new List<string> { DistinguishedName };
+            for (int i = 0; i < members.Count; i++)
+                foreach (Principal group in Context.Search("(&" + GroupFilter + "(groupType:1.2.840.113556.1.4.803:=2147483648)(member="
+                    + PrincipalContext.Escape(members[i]) + "))", true, false))
+                    if (!members.Contains(group.DistinguishedName, StringComparer.OrdinalIgnoreCase)) { members.Add(group.DistinguishedName); groups.Add(group); }
+            return new PrincipalSearchResult<Principal>(groups);
         }
     }
 

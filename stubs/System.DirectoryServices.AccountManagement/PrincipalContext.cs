@@ -21,6 +21,8 @@ namespace System.DirectoryServices.AccountManagement
         private readonly string _container;
         private readonly AuthenticationTypes _auth;
         private string _domainRoot;
+        // The root DSE by its empty name: Mono's DirectoryEntry looks for an entry called "RootDSE" when asked for its properties.
+        private const string RootDse = "";
 
         public PrincipalContext(ContextType contextType) : this(contextType, null, null) { }
 
@@ -44,13 +46,13 @@ namespace System.DirectoryServices.AccountManagement
             return "LDAP://" + (_name == null ? "" : _name + "/") + dn;
         }
 
-        /// <summary>The domain's default naming context, read once from RootDSE.</summary>
+        /// <summary>The domain's default naming context, read once from the root DSE.</summary>
         private string DomainRoot
         {
             get
             {
                 if (_domainRoot == null)
-                    using (DirectoryEntry rootDse = new DirectoryEntry(LdapPath("RootDSE")) { AuthenticationType = _auth })
+                    using (DirectoryEntry rootDse = new DirectoryEntry(LdapPath(RootDse)) { AuthenticationType = _auth })
                         _domainRoot = rootDse.Properties["defaultNamingContext"].Value.ToString();
                 return _domainRoot;
             }
@@ -61,9 +63,16 @@ namespace System.DirectoryServices.AccountManagement
         {
             // An empty password would make an unauthenticated bind, which LDAP servers grant to anyone.
             if (string.IsNullOrEmpty(userName) || string.IsNullOrEmpty(password)) return false;
+            // A logon name binds as its user's distinguished name: a directory other than Active Directory takes only that.
+            if (!userName.Contains("="))
+            {
+                UserPrincipal user = UserPrincipal.FindByIdentity(this, userName);
+                if (user == null) return false;
+                userName = user.DistinguishedName;
+            }
             try
             {
-                using (DirectoryEntry entry = new DirectoryEntry(LdapPath("RootDSE"), userName, password, _auth))
+                using (DirectoryEntry entry = new DirectoryEntry(LdapPath(RootDse), userName, password, _auth))
                     entry.RefreshCache();
                 return true;
             }
@@ -86,7 +95,8 @@ namespace System.DirectoryServices.AccountManagement
         {
             List<Principal> found = new List<Principal>();
             using (DirectoryEntry root = new DirectoryEntry(LdapPath(wholeDomain || _container == null ? DomainRoot : _container)) { AuthenticationType = _auth })
-            using (DirectorySearcher searcher = new DirectorySearcher(root, filter, null, SearchScope.Subtree))
+            // Every property and a subtree search are the searcher's defaults (Mono's constructor refuses a null property list).
+            using (DirectorySearcher searcher = new DirectorySearcher(root, filter))
             {
                 if (firstOnly) searcher.SizeLimit = 1;
                 using (SearchResultCollection results = searcher.FindAll())

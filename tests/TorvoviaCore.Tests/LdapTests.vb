@@ -2,6 +2,10 @@ Imports Torvovia.Core
 Imports Torvovia.Interfaces
 Imports Xunit
 
+' The sync makes business objects without arguments, which take the last CoreApplication's (one shared) system
+' arguments: tests that each make their own CoreApplication run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' LDAP against the directory stand-in that scripts/ldap-start runs (slapd with stubs/ActiveDirectory's
 ''' domain on 127.0.0.1, port LDAP_PORT or 3389) and the SQL Server stand-in that scripts/test starts.

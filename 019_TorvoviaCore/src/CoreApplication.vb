@@ -1327,8 +1327,13 @@ Partial Public Class CoreApplication
 
     Public Function GetLDAPRootDSEPath() As String Implements ISeltaRenApplication.GetLDAPRootDSEPath
 
-        ' Create DirectoryEntry object for the RootDSE object using LDAP provider.
-        Dim myRootDSE As New DirectoryEntry("LDAP://RootDSE")
+        Call LdapInit()
+        ' Create DirectoryEntry object for the RootDSE object using LDAP provider, on the server of
+        ' the LDAP settings when they name one.
+        Dim myRootDSE As New DirectoryEntry("LDAP://" & If(_LDAPDomainAndPort.Length = 0, "", _LDAPDomainAndPort & "/") & "RootDSE")
+        ' Mono's DirectoryEntry reads a root DSE's properties once its Name has been read (before,
+        ' it looks for an entry called RootDSE); on Windows reading it changes nothing.
+        Dim rootName As String = myRootDSE.Name
 
         ' Retrieve the default naming context from the RootDSE object.
         ' Note: This name can be used to bind to the default domain container.

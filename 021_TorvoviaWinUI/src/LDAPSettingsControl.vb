@@ -365,6 +365,8 @@ Public Class LDAPSettingsControl
 
     Private Sub ActiveDirectoryDataTableAddItems(datTable As DataTable)
         Dim parent As String = Nothing   'for local machines name goes here
+        ' A domain and port on this page name the server: the tree starts at its default naming context.
+        If AppRegistry.LdapDomainNameAndPort.Length > 0 Then parent = "LDAP://" & AppRegistry.LdapDomainNameAndPort & "/" & mSysArgs.CoreApp.GetLDAPRootDSEPath
         Dim objParent As New DirectoryServices.DirectoryEntry(parent)
         Try
             AddChildRows(datTable, objParent)
@@ -382,7 +384,8 @@ Public Class LDAPSettingsControl
             ' skipped along with everything beneath them.
             Select Case childEntry.SchemaClassName
                 Case "organizationalUnit"
-                    datTable.Rows.Add(childEntry.Guid, parentEntry.Guid, childEntry.Name, Replace(childEntry.Path, "LDAP://", String.Empty))
+                    ' The path keeps the distinguished name only, without the provider and any server name.
+                    datTable.Rows.Add(EntryGuid(childEntry), EntryGuid(parentEntry), childEntry.Name, childEntry.Path.Substring(childEntry.Path.LastIndexOf("/"c) + 1))
                     ' If reading a unit's children fails, the unit's own row is kept and it shows
                     ' no children.
                     Try
@@ -393,6 +396,18 @@ Public Class LDAPSettingsControl
             End Select
         Next
     End Sub
+    ''' <summary>
+    ''' The entry's GUID; Mono's DirectoryEntry has none (NotImplementedException), so there one is made from its path.
+    ''' </summary>
+    Private Shared Function EntryGuid(entry As System.DirectoryServices.DirectoryEntry) As Guid
+        Try
+            Return entry.Guid
+        Catch ex As NotImplementedException
+            Using md5 As System.Security.Cryptography.MD5 = System.Security.Cryptography.MD5.Create()
+                Return New Guid(md5.ComputeHash(System.Text.Encoding.UTF8.GetBytes(entry.Path)))
+            End Using
+        End Try
+    End Function
     Private Sub BtnTreeListRefresh_Click(sender As Object, e As EventArgs) Handles BtnTreeListRefresh.Click
         Try
             ActiveDirControlsLoad()

@@ -496,7 +496,9 @@ namespace DevExpress.XtraEditors.Repository
 
     public class RepositoryItemTreeListLookUpEdit : RepositoryItemLookUpEditBase
     {
-        public XtraTreeList.TreeList TreeList { get; set; } = new XtraTreeList.TreeList();
+        XtraTreeList.TreeList treeList = new XtraTreeList.TreeList();
+        // The tree holds the lookup's rows, so that a caller finds the node of the edit value (FindNodeByKeyID).
+        public XtraTreeList.TreeList TreeList { get { if (treeList.DataSource != DataSource) treeList.DataSource = DataSource; return treeList; } set { treeList = value; } }
         public override BaseEdit CreateEditor() => new TreeListLookUpEdit();
     }
 

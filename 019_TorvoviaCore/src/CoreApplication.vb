@@ -1327,8 +1327,13 @@ Partial Public Class CoreApplication
 
     Public Function GetLDAPRootDSEPath() As String Implements ISeltaRenApplication.GetLDAPRootDSEPath
 
-        ' Create DirectoryEntry object for the RootDSE object using LDAP provider.
-        Dim myRootDSE As New DirectoryEntry("LDAP://RootDSE")
+        Call LdapInit()
+        ' Create DirectoryEntry object for the RootDSE object using LDAP provider, on the server of
+        ' the LDAP settings when they name one.
+        Dim myRootDSE As New DirectoryEntry("LDAP://" & If(_LDAPDomainAndPort.Length = 0, "", _LDAPDomainAndPort & "/") & "RootDSE")
+        ' Mono's DirectoryEntry reads a root DSE's properties once its Name has been read (before,
+        ' it looks for an entry called RootDSE); on Windows reading it changes nothing.
+        Dim rootName As String = myRootDSE.Name
 
         ' Retrieve the default naming context from the RootDSE object.
         ' Note: This name can be used to bind to the default domain container.
@@ -1439,9 +1444,9 @@ Partial Public Class CoreApplication
                 isNew = True
             Else
                 isNew = False
-                ' Apostrophes are doubled for the DataTable filter, so O'Brien becomes
-                ' LogonName='O''Brien'.
-                Dim records() = dtAppUser.Select(String.Format("LogonName='{0}'", Replace(ldapPrincipal.SamAccountName, "'", "''")))
+                ' The listing holds each user's id and name, not its logon name: the user just
+                ' opened by logon name is found by its id.
+                Dim records() = dtAppUser.Select(String.Format("AppUserId={0}", MyUser.ID))
                 If records.Length > 0 Then
                     records(0)("delete") = False
                 End If

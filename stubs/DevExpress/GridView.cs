@@ -59,6 +59,14 @@ namespace DevExpress.XtraGrid.Views.Base
             base.SetGridControl(grid);
             var g = grid.Grid;
             g.CurrentCellChanged += (s, e) => CheckFocusedRow();
+            // Mono moves the current cell off a row that the list deletes onto the next row: after the last data row of an
+            // editable view that is the new-item row, which starts a new item and leaves the deleted row's cell current, so
+            // that the next rebind reports "Index was out of range". The view moves it first, to the row before, as the real grid does.
+            Source.CurrencyManager.ListChanged += (s, e) =>
+            {
+                if (e.ListChangedType == ListChangedType.ItemDeleted && g.CurrentCell?.RowIndex == e.NewIndex && e.NewIndex + 1 == g.NewRowIndex)
+                    FocusedRowHandle = e.NewIndex > 0 ? e.NewIndex - 1 : GridControl.InvalidRowHandle;
+            };
             g.CellValueChanged += (s, e) => { if (!binding && e.RowIndex >= 0 && e.ColumnIndex >= 0) { rowDirty = true; OnCellValueChanged(new CellValueChangedEventArgs(e.RowIndex, ColumnOf(e.ColumnIndex), g.Rows[e.RowIndex].Cells[e.ColumnIndex].Value)); } };
             g.CurrentCellDirtyStateChanged += (s, e) =>
             {

@@ -58,12 +58,13 @@ Public Class ListControlTests
                 edit.Close()
             Next
 
-            ' Delete asks first: the confirmation is answered Yes as soon as it shows.
+            ' Delete asks first: each box is answered Yes as soon as it shows, and its title kept.
+            Dim asked As New List(Of String)
             Dim answer As New Timer With {.Interval = 200}
             AddHandler answer.Tick, Sub()
                                         For Each f As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().ToList()
                                             If f.Modal Then
-                                                answer.Stop()
+                                                asked.Add(f.Text)
                                                 f.DialogResult = DialogResult.Yes
                                             End If
                                         Next
@@ -73,6 +74,25 @@ Public Class ListControlTests
             list.ClickDelete()
             list.ClickRefresh()
             Assert.Equal(1, list.GridView.RowCount)
+
+            ' The Users screen's grid is editable: deleting its last row leaves the row before focused, and no error box.
+            Dim user As New AppUser(coreApp.SysArgs)
+            user.AddNew()
+            user.AppUserName = "Grader"
+            user.LogonName = "grader"
+            user.AppUserTypeId = 1
+            Assert.Equal(IMethodResult.MethodResultStatus.Success, user.SaveRecord().Result)
+            Dim users As New Torvovia.WinUI.AppUserListControl With {.Dock = DockStyle.Fill}
+            host.Controls.Add(users)
+            users.Init(coreApp.SysArgs)
+            users.RefreshData()
+            Assert.Equal(2, users.GridView.RowCount)
+            users.GridView.FocusedRowHandle = users.GridView.LocateByValue("Logon Name", "grader")
+            FindControls(Of Button)(users).Single(Function(b) b.Name = "btnDelete").PerformClick()
+            answer.Stop()
+            Assert.Equal(1, users.GridView.RowCount)
+            Assert.Equal(0, users.GridView.FocusedRowHandle)
+            Assert.Equal({"Delete App User Group Records", "Delete App User Records"}, asked)
         End Using
     End Sub
 

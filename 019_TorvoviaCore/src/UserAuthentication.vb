@@ -126,8 +126,6 @@ Public Class UserAuthentication
     ''' </summary>
     Public Shared Function VerifyPassword(ByVal password As String, ByVal storedPassword As String) As Boolean
         If String.IsNullOrEmpty(storedPassword) Then Return String.IsNullOrEmpty(password)
-        ' StartUp's command-line logins by name (/b) hand in the stored form itself.
-        If password = storedPassword Then Return True
         If storedPassword.StartsWith("$2") Then Return New AccessControl.PasswordFactory(Nothing).CheckPasswordAgainstHash(password, storedPassword)
         Return EncryptString(password) = storedPassword
     End Function

@@ -296,7 +296,8 @@ Public Class StartUp
     Private Function AutoLoginAsUser(radApp As Interfaces.ISeltaRenApplication, logonName As String) As Boolean
         Dim myAppUser As New AppUser(radApp.SysArgs)
         If myAppUser.OpenRecordByAppUserLogon(logonName).Result = Interfaces.IMethodResult.MethodResultStatus.Pass Then
-            If radApp.CurrentAppUser.Login(logonName, myAppUser.Password).Result = Interfaces.IMethodResult.MethodResultStatus.Pass Then
+            ' Logs in by name: the login that takes no password, as with Windows authentication.
+            If radApp.Login(logonName, String.Empty, True) Then
                 Return True
             End If
         End If

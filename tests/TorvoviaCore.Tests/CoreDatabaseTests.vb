@@ -28,6 +28,10 @@ Public Class CoreDatabaseTests
     Public Sub TheSeededAdministratorLogsInAndAWrongPasswordIsRefused()
         Assert.Equal(IMethodResult.MethodResultStatus.Success, New AppUser(_app.SysArgs).Login("admin", "admin").Result)
         Assert.NotEqual(IMethodResult.MethodResultStatus.Success, New AppUser(_app.SysArgs).Login("admin", "wrong").Result)
+        ' Nor is the stored form of the password taken for it.
+        Dim admin As New AppUser(_app.SysArgs)
+        admin.OpenRecordByAppUserLogon("admin")
+        Assert.NotEqual(IMethodResult.MethodResultStatus.Success, New AppUser(_app.SysArgs).Login("admin", admin.Password).Result)
     End Sub
 
     <Fact>

@@ -4521,7 +4521,7 @@ INSERT INTO [dbo].[AccountingSystem] ([AccountingSystemId], [AccountingSystemCod
   (14, 'Custom', 'Custom'), (15, 'BusinessCe', 'Business Central');
 GO
 INSERT INTO [dbo].[AttributeType] ([AttributeTypeId], [AttributeType]) VALUES
-  (1, 'Supplier'), (2, 'Location'), (3, 'Customer'), (4, 'Marketer'), (5, 'Product');
+  (1, 'Supplier'), (2, 'Facility'), (3, 'Customer'), (4, 'Marketer'), (5, 'Product');
 GO
 INSERT INTO [dbo].[BankAccountFormat] ([BankAccountFormatId], [BankAccountFormatCode], [BankAccountFormatDescription]) VALUES
   (1, 'Nz', 'Nz'), (2, 'Aus', 'Aus');
@@ -4530,14 +4530,14 @@ INSERT INTO [dbo].[BankingExportFormat] ([BankingExportFormatId], [BankingExport
   (1, 'Anz'), (2, 'Bnz'), (3, 'Asb');
 GO
 INSERT INTO [dbo].[BatchCreationRule] ([BatchCreationRuleId], [BatchCreationRuleCode]) VALUES
-  (1, 'FarmBatchCreationRule'), (2, 'BatchPerPlanting');
+  (1, 'BatchPerHarvestDate'), (2, 'BatchPerPlanting');
 GO
 INSERT INTO [dbo].[BinFillingMode] ([BinFillingModeId], [BinFillingModeCode], [BinFillingModeDescription]) VALUES
   (3, 'Add', 'Add'), (4, 'AddDifference', 'Add Difference'), (5, 'Both', 'Both');
 GO
 INSERT INTO [dbo].[CharacteristicParent] ([CharacteristicParentId], [CharacteristicParentDescription]) VALUES
-  (1, 'Despatch'), (2, 'Credit Note'), (3, 'Purchase Order'), (4, 'Packrun'), (5, 'Template'),
-  (6, 'Payment Account'), (7, 'Payment Account Operational Cost'), (8, 'Debit'), (9, 'Sell Line'),
+  (1, 'Despatch'), (2, 'Credit'), (3, 'Purchase Order'), (4, 'Packrun'), (5, 'Template'),
+  (6, 'Payment Account'), (7, 'Payment Account Operational Cost'), (8, 'Debit'), (9, 'Master Purchase Order'),
   (10, 'Payment Pool'), (11, 'Cash On Delorvery'), (12, 'Pack'), (13, 'Purchase Order Header');
 GO
 INSERT INTO [dbo].[CharacteristicType] ([CharacteristicTypeId], [CharacteristicTypeDescription]) VALUES
@@ -4738,13 +4738,13 @@ INSERT INTO [dbo].[InvoiceNumberFormat] ([InvoiceNumberFormatId], [InvoiceNumber
   (1, 'Pooland Grower Number'), (2, 'Increment');
 GO
 INSERT INTO [dbo].[InvoiceType] ([InvoiceTypeId], [InvoiceTypeCode], [InvoiceTypeDescription]) VALUES
-  (1, 'SalesInvoice', 'Sales Invoice'), (2, 'SalesCredit', 'Sales Credit'),
-  (3, 'ServiceInvoice', 'Service Invoice'), (4, 'PurchaseOrder', 'Purchase Order'),
-  (5, 'SelfBilledPayment', 'Self Billed Payment'), (7, 'PurchaseOrderGroup', 'Purchase Order Group'),
-  (9, 'DebitNote', 'Debit Note'), (10, 'GrowerPayment', 'Grower Payment'),
-  (11, 'PaymentAdvice', 'Payment Advice'), (12, 'RestockingFee', 'Restocking Fee'),
-  (13, 'FreightCharge', 'Freight Charge'), (14, 'StatementInvoice', 'Statement Invoice'),
-  (15, 'LabourChargeInvoice', 'Labour Charge Invoice'), (16, 'LabourPayment', 'Labour Payment');
+  (1, 'SalesInvoice', 'Sales Invoice'), (2, 'CreditNote', 'Credit Note'),
+  (3, 'ServiceInvoice', 'Service Invoice'), (4, 'PurchaseOrder', 'Purchase Order'), (5, 'Bcti', 'Bcti'),
+  (7, 'PurchaseOrderGroup', 'Purchase Order Group'), (9, 'DebitNote', 'Debit Note'),
+  (10, 'GrowerPayment', 'Grower Payment'), (11, 'PaymentAdvice', 'Payment Advice'),
+  (12, 'RestockingFee', 'Restocking Fee'), (13, 'FreightCharge', 'Freight Charge'),
+  (14, 'StatementInvoice', 'Statement Invoice'), (15, 'LabourChargeInvoice', 'Labour Charge Invoice'),
+  (16, 'LabourPayment', 'Labour Payment');
 GO
 INSERT INTO [dbo].[InwardReceiptCharacteristic] ([InwardReceiptCharacteristicId], [InwardReceiptCharacteristicDescription]) VALUES
   (1, 'Grade'), (2, 'Variety'), (3, 'Supplier');
@@ -4817,30 +4817,29 @@ INSERT INTO [dbo].[OrderStatus] ([OrderStatusID], [OrderStatusDescription]) VALU
   (1, 'Current'), (2, 'Archived'), (3, 'Completed'), (4, 'Cancelled'), (5, 'Pending'), (6, 'Provisional');
 GO
 INSERT INTO [dbo].[OrderType] ([OrderTypeID], [OrderTypeDescription]) VALUES
-  (1, 'Sales Order'), (2, 'Transfer'), (3, 'Sale And Transfer'), (4, 'Packaging Transfer'),
-  (5, 'Seed Planting'), (11, 'Stock'), (12, 'Purchase'), (13, 'Internal'), (14, 'Colour Packing'),
-  (15, 'Return Order');
+  (1, 'Sale'), (2, 'Transfer'), (3, 'Sale And Transfer'), (4, 'Packaging Transfer'), (5, 'Seed Planting'),
+  (11, 'Stock'), (12, 'Purchase'), (13, 'Internal'), (14, 'Colour Packing'), (15, 'Return Order');
 GO
 INSERT INTO [dbo].[OrderUnitType] ([OrderUnitTypeID], [OrderUnitTypeCode]) VALUES
-  (1, 'Kg'), (2, 'Count'), (3, 'Trays'), (4, 'MixCount'), (8, 'Pallet'), (13, 'Both'), (14, 'TrayOrUnit');
+  (1, 'Kg'), (2, 'Count'), (3, 'Pack'), (4, 'MixCount'), (8, 'Pallet'), (13, 'Both'), (14, 'TrayOrUnit');
 GO
 INSERT INTO [dbo].[PackagingMaterialReceiptStatus] ([PackagingMaterialReceiptStatusId], [PackagingMaterialReceiptStatusDescription]) VALUES
   (2, 'Processed');
 GO
 INSERT INTO [dbo].[PackingMode] ([PackingModeId], [PackingModeCode], [PackingModeDescription]) VALUES
-  (1, 'PalletPacking', 'Pallet Packing'), (2, 'Unpalletised', 'Unpalletised');
+  (1, 'Palletised', 'Palletised'), (2, 'Unpalletised', 'Unpalletised');
 GO
 INSERT INTO [dbo].[PackoutReportFormat] ([PackoutReportFormatId], [PackoutReportFormatCode], [PackoutReportFormatDescription]) VALUES
-  (1, 'GardeVia', 'Garde Via'), (2, 'VeldeRix', 'Velde Rix'), (3, 'Lanlebex', 'Lanlebex'),
+  (1, 'GardeVia', 'Garde Via'), (2, 'VeldeRix', 'Velde Rix'), (3, 'PackingStation', 'Packing Station'),
   (4, 'EvtaLia', 'Evta Lia'), (5, 'ZennoTra', 'Zenno Tra'), (6, 'AutoCalculateWaste', 'Auto Calculate Waste'),
   (7, 'Overpack', 'Overpack'), (8, 'DalvaTroStandard', 'Dalva Tro Standard'),
   (9, 'DalvaTroIxrolio', 'Dalva Tro Ixrolio'), (10, 'DalvaTroDorviVia', 'Dalva Tro Dorvi Via'),
-  (11, 'DalvaTroBraronor', 'Dalva Tro Braronor'),
-  (12, 'AvocadoElviriaBrasaZaquash', 'Avocado Elviria Brasa Zaquash'), (13, 'FenmeBex', 'Fenme Bex'),
-  (14, 'BelraNor', 'Belra Nor'), (15, 'BrideVia', 'Bride Via'), (16, 'EvtaLiaNew', 'Evta Lia New'),
-  (17, 'Rice', 'Rice'), (18, 'BelraNorVic', 'Belra Nor Vic'), (19, 'AvocadoEvtaTor', 'Avocado Evta Tor'),
-  (20, 'NewZealandFruit', 'New Zealand Fruit'), (21, 'NormerixLiteSpreadsheet', 'Normerix Lite Spreadsheet'),
-  (22, 'CYNETEC', 'CYNETEC'), (23, 'FensaLinPackaging', 'Fensa Lin Packaging'), (24, 'BelneFen', 'Belne Fen'),
+  (11, 'DalvaTroBraronor', 'Dalva Tro Braronor'), (12, 'BrasaZaquash', 'Brasa Zaquash'),
+  (13, 'FenmeBex', 'Fenme Bex'), (14, 'BelraNor', 'Belra Nor'), (15, 'BrideVia', 'Bride Via'),
+  (16, 'EvtaLiaNew', 'Evta Lia New'), (17, 'Rice', 'Rice'), (18, 'BelraNorVic', 'Belra Nor Vic'),
+  (19, 'AvocadoEvtaTor', 'Avocado Evta Tor'), (20, 'NewZealandFruit', 'New Zealand Fruit'),
+  (21, 'NormerixLiteSpreadsheet', 'Normerix Lite Spreadsheet'), (22, 'CYNETEC', 'CYNETEC'),
+  (23, 'FensaLinPackaging', 'Fensa Lin Packaging'), (24, 'BelneFen', 'Belne Fen'),
   (25, 'BelvarexPackaging', 'Belvarex Packaging'), (26, 'DalvatroVelralin', 'Dalvatro Velralin'),
   (27, 'ANT', 'ANT'), (28, 'ObvoToRun', 'Obvo To Run'), (29, 'EVRETO', 'EVRETO'), (30, 'ASP', 'ASP'),
   (31, 'ANTComponents', 'ANT Components'), (32, 'GaltatiaFreshPack', 'Galtatia Fresh Pack'),
@@ -4861,11 +4860,11 @@ INSERT INTO [dbo].[PackrunProcessingType] ([PackrunProcessingTypeId], [PackrunPr
   (2, 'Packed', 'Packed'), (5, 'Tipped', 'Tipped');
 GO
 INSERT INTO [dbo].[PackrunStatus] ([PackrunStatusID], [PackrunStatusDescription]) VALUES
-  (1, 'Open'), (2, 'Completed'), (3, 'Pending');
+  (1, 'Current'), (2, 'Completed'), (3, 'Pending');
 GO
 INSERT INTO [dbo].[PackStatus] ([PackStatusID], [PackStatusDescription]) VALUES
-  (1, 'Packed'), (2, 'In Pallet'), (3, 'Credit Deleted'), (4, 'Deleted'), (5, 'Re Tipped'), (6, 'Write Off'),
-  (7, 'Tipped'), (8, 'In Transit'), (9, 'Downgraded'), (10, 'Wasted'), (11, 'Allocated To Despatch'),
+  (1, 'Packed'), (2, 'Instore'), (3, 'Despatched'), (4, 'Deleted'), (5, 'Re Tipped'), (6, 'Write Off'),
+  (7, 'Tipped'), (8, 'In Transit'), (9, 'Downgraded'), (10, 'Wasted'), (11, 'Allocated'),
   (12, 'Allocated Packrun'), (13, 'Inbound'), (14, 'Returned'), (15, 'Proposed'), (16, 'Issued'),
   (20, 'Despatched In Progress'), (21, 'Packed And Sold'), (22, 'Provisional');
 GO
@@ -4879,9 +4878,9 @@ INSERT INTO [dbo].[PalletiseMode] ([PalletiseModeId], [PalletiseModeCode], [Pall
 GO
 INSERT INTO [dbo].[PalletStatus] ([PalletStatusID], [PalletStatusDescription]) VALUES
   (1, 'Instore'), (2, 'Despatched'), (3, 'Deleted'), (4, 'Tipped'), (5, 'In Transit'), (6, 'Write Off'),
-  (7, 'Packed'), (8, 'Allocated'), (9, 'Tipping'), (10, 'Allocated Packrun'), (11, 'Inbound'),
-  (12, 'Returned Dock Door'), (14, 'Proposed'), (15, 'Issued'), (17, 'Partial Dispatched'),
-  (22, 'Despatched In Progress'), (23, 'Despatch Baled'), (24, 'Awaiting Shipping Info');
+  (7, 'Packed'), (8, 'Allocated'), (9, 'Tipping'), (10, 'Allocated Packrun'), (11, 'Inbound'), (12, 'Returned'),
+  (14, 'Proposed'), (15, 'Issued'), (17, 'Partial Dispatched'), (22, 'Despatched In Progress'),
+  (23, 'Despatch Baled'), (24, 'Awaiting Shipping Info');
 GO
 INSERT INTO [dbo].[PaymentLevel] ([PaymentLevelId], [PaymentLevelCode], [PaymentLevelDescription]) VALUES
   (1, 'Supplier', 'Supplier'), (2, 'SupplierModule', 'Supplier Module'), (3, 'Packrun', 'Packrun');
@@ -4921,8 +4920,7 @@ INSERT INTO [dbo].[PricingPeriodType] ([PricingPeriodTypeId], [PricingPeriodType
   (1, 'Customer', 'Customer'), (2, 'Supplier', 'Supplier'), (3, 'Day', 'Day');
 GO
 INSERT INTO [dbo].[PrinterType] ([PrinterTypeId], [PrinterTypeCode], [PrinterTypeDescription]) VALUES
-  (1, 'Driver', 'Driver'), (2, 'Cloud', 'Cloud'), (3, 'iStar_Local', 'i Star_Local'),
-  (4, 'EvdaNia', 'Evda Nia');
+  (1, 'Driver', 'Driver'), (2, 'Cloud', 'Cloud'), (3, 'TcpIp', 'Tcp Ip'), (4, 'EvdaNia', 'Evda Nia');
 GO
 INSERT INTO [dbo].[PrintingAreaCustomDisplayModeMappingFieldName] ([PrintingAreaCustomDisplayModeMappingFieldNameId], [FieldName]) VALUES
   (1, 'Product Code'), (2, 'Product Description'), (3, 'Produce Code'), (4, 'Produce Description'),
@@ -4953,7 +4951,7 @@ INSERT INTO [dbo].[ProcessParentType] ([ProcessParentTypeId], [ProcessParentType
   (1, 'PalletLine', 'Pallet Line');
 GO
 INSERT INTO [dbo].[ProcessStatus] ([ProcessStatusId], [ProcessStatusCode], [ProcessStatusDescription]) VALUES
-  (1, 'Queued', 'Queued'), (2, 'InProgress', 'In Progress');
+  (1, 'Pending', 'Pending'), (2, 'InProgress', 'In Progress');
 GO
 INSERT INTO [dbo].[ProcessType] ([ProcessTypeId], [ProcessTypeCode], [ProcessTypeDescription]) VALUES
   (1, 'RecalculateStoredCosts', 'Recalculate Stored Costs');

@@ -5066,3 +5066,32 @@ GO
 INSERT INTO [dbo].[UnitOfMeasure] ([UnitOfMeasureId], [UnitOfMeasureCode], [UnitOfMeasureDescription]) VALUES
   (1, 'Kgs', 'Kgs'), (2, 'Unit', 'Unit'), (3, 'Bin', 'Bin'), (4, 'Tonnes', 'Tonnes');
 GO
+-- issue 24, MyobAdvanceExport (010): the sales invoice lines (TypeId 1) that the accounting export reads back by Id.
+-- The invoice number is the despatch's reference (as the sales invoice report prints it); account and sub-account are
+-- the product's accounting branch and sub-branch, as the purchase order group rows take theirs.
+CREATE VIEW [dbo].[vw_InvoiceLinesExport] AS
+SELECT si.[SalesInvioceID] AS [Id], d.[DespatchRef] AS [InvoiceNumber], si.[SalesInvoiceDate] AS [InvoiceDate],
+  p.[ProductCode], p.[ProductDescription], sil.[Quantity], sil.[UnitPrice], ISNULL(ol.[GSTApplicable], 0) AS [GSTApplicable],
+  sil.[Quantity] * sil.[UnitPrice] AS [Amount], c.[CustomerCode] AS [Code], CAST(0 AS BIT) AS [Selected],
+  1 AS [TypeId], 'Sales Invoice' AS [Type], o.[OrderNumber] AS [Reference], c.[DebtorId], dt.[DebtorCode] AS [Debtor],
+  -1 AS [SupplierId], 'N/A' AS [Supplier], c.[CustomerID] AS [CustomerId], c.[CustomerDescription] AS [Customer],
+  si.[Exported], p.[GSTApplicable] AS [GstApplicableProduct],
+  CASE WHEN ol.[GSTApplicable] = 1 AND p.[GSTApplicable] = 1 THEN sil.[Quantity] * sil.[UnitPrice] * ISNULL(g.[Rate], 0) / 100 ELSE 0 END AS [GstAmount],
+  ISNULL(m.[ExcludeFromAccountingExport], 0) AS [ExcludeFromAccountingExport], o.[OrderID], o.[OrderNumber], o.[OrderDate],
+  c.[GenerateSingleSalesInvoice], o.[PONumber], ab.[AccountingBranchCode] AS [Account],
+  ab.[AccountingBranchDescription] AS [AccountDescription], asb.[AccountingBranchCode] AS [SubAccount], c.[BranchCode] AS [Branch],
+  ol.[OrderUnitTypeID], ol.[LineNumber], c.[GLCode]
+FROM [dbo].[SalesInvoiceLine] sil
+  INNER JOIN [dbo].[SalesInvoice] si ON si.[SalesInvioceID] = sil.[SalesInvoiceID]
+  INNER JOIN [dbo].[Despatch] d ON d.[DespatchID] = si.[DespatchID]
+  INNER JOIN [dbo].[Order] o ON o.[OrderID] = d.[OrderID]
+  INNER JOIN [dbo].[Customer] c ON c.[CustomerID] = o.[CustomerID]
+  INNER JOIN [dbo].[Product] p ON p.[ProductId] = sil.[ProductID]
+  LEFT JOIN [dbo].[OrderLine] ol ON ol.[OrderLineID] = sil.[OrderLineId]
+  LEFT JOIN [dbo].[Debtor] dt ON dt.[DebtorId] = c.[DebtorId]
+  LEFT JOIN [dbo].[Marketer] m ON m.[MarketerId] = o.[MarketerId]
+  LEFT JOIN [dbo].[AccountingBranch] ab ON ab.[AccountingBranchId] = p.[AccountingBranchId]
+  LEFT JOIN [dbo].[AccountingBranch] asb ON asb.[AccountingBranchId] = p.[AccountingSubBranchId]
+  LEFT JOIN [dbo].[GSTRate] g ON g.[StartDate] <= si.[SalesInvoiceDate] AND g.[EndDate] >= si.[SalesInvoiceDate]
+WHERE sil.[DeletedDate] = '20991231' AND si.[DeletedDate] = '20991231';
+GO

@@ -1,0 +1,74 @@
+Imports DorleZa.BusinessObjects
+Imports DorleZa.ApplicationLogic.NotificationHandlers
+Imports Torvovia.Core
+Imports Torvovia.Interfaces
+Imports Xunit
+
+''' <summary>
+''' The accounting exports that post to an outside ledger, each against its stand-in in stubs/, on one new catalog
+''' with the DorleZa tables; the data is the examples program's (examples/Accounting.vb).
+''' </summary>
+Public Class AccountingApiExportTests
+    Implements IClassFixture(Of AccountingApiExportTests.Catalog)
+
+    ''' <summary>A new catalog with the DorleZa tables, installed once for the class.</summary>
+    Public NotInheritable Class Catalog
+        Public ReadOnly App As New CoreApplication(
+            $"Data Source=127.0.0.1,1433;Initial Catalog=DorleZaTest{Guid.NewGuid().ToString("N").Substring(0, 8)};User ID=sa;Password=sa", False)
+
+        Public Sub New()
+            Dim installed = DorleZaApplication.InstallAndRegister(App.SysArgs)
+            If installed.Result <> IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException(installed.ErrorMessage)
+            NotificationRegistry.Register(App)
+            App.SysArgs.AppUserId = 1
+        End Sub
+    End Class
+
+    Private ReadOnly _sysArgs As ISystemArguments
+
+    Public Sub New(ByVal catalog As Catalog)
+        _sysArgs = catalog.App.SysArgs
+    End Sub
+
+    Private Sub UseMyob(ByVal url As String, ByVal password As String)
+        With Registry.AppReg(_sysArgs)
+            .AccountingAPIUrl = url
+            .AccountingAPIUserName = "exporter"
+            .AccountingAPIPassword = password
+            .AccountingAPICompany = "Packhouse"
+            .MYOBBranch = "MAIN"
+        End With
+    End Sub
+
+    <Fact>
+    Public Sub MyobAdvanceExportPutsEachSalesInvoiceWithItsLinesAndTaxTotals()
+        Using ledger As New MyobAdvancedStandIn.Server("http://127.0.0.1:0", "exporter", "pw", "Packhouse")
+            UseMyob(ledger.Url, "pw")
+            Dim rows = DorleZaExamples.Accounting.SalesInvoiceLinesToExport(_sysArgs, DorleZaExamples.Accounting.MakeSalesInvoice(_sysArgs, "100001"))
+
+            Dim result = New DorleZa.DataExport.MyobAdvanceExport(_sysArgs).Export(rows)
+
+            Assert.True(result.Result = IMethodResult.MethodResultStatus.Successful, result.ErrorMessage)
+            Dim inv = ledger.Records("Invoice").Single()
+            Assert.Equal({"S100001/1", "FC100001", "PO-100001"}, {"ReferenceNbr", "Customer", "CustomerOrder"}.Select(Function(k) CStr(inv(k)("value"))).ToArray())
+            Assert.Equal({125D, 120D}, inv("Details").Select(Function(d) CDec(d("Amount")("value"))).ToArray())
+            Assert.Equal({"PACK", "KG"}, inv("Details").Select(Function(d) CStr(d("UOM")("value"))).ToArray())
+            Assert.Equal("4100001", CStr(inv("Details")(0)("Account")("value")))
+            ' GST 15% on the tray line only; the bin line goes into the GST-free total.
+            Assert.Equal({18.75D, 0D}, inv("TaxDetails").Select(Function(t) CDec(t("TaxAmount")("value"))).ToArray())
+            Assert.Equal(120D, CDec(inv("TaxDetails")(1)("TaxableAmount")("value")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MyobAdvanceExportStopsWhenTheLedgerRefusesTheSignIn()
+        Using ledger As New MyobAdvancedStandIn.Server("http://127.0.0.1:0", "exporter", "pw", "Packhouse")
+            UseMyob(ledger.Url, "wrong")
+            Dim rows = DorleZaExamples.Accounting.SalesInvoiceLinesToExport(_sysArgs, DorleZaExamples.Accounting.MakeSalesInvoice(_sysArgs, "100002"))
+
+            Assert.Throws(Of Net.Http.HttpRequestException)(Function() New DorleZa.DataExport.MyobAdvanceExport(_sysArgs).Export(rows))
+            Assert.Empty(ledger.Records("Invoice"))
+        End Using
+    End Sub
+
+End Class

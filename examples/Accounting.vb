@@ -40,6 +40,54 @@ Public Module Accounting
         Return 0
     End Function
 
+#Region " Business Central "
+
+    ''' <summary>
+    ''' The Business Central settings that the exports and imports read, for the stand-in (stubs/BusinessCentral) at
+    ''' url: its token endpoint url/token and its API url/api/v2.0/.
+    ''' </summary>
+    Public Sub UseBusinessCentral(ByVal sysArgs As ISystemArguments, ByVal url As String, ByVal clientId As String, ByVal secret As String, ByVal company As String)
+        With Registry.AppReg(sysArgs)
+            .MicrosoftURL = url & "/token"
+            .BusinessCentralTransactionAPIURL = url & "/api/v2.0/"
+            .BusinessCentralAPIURL = url & "/api/v2.0/"
+            .ClientID = clientId
+            .ClientSQL = secret
+            .ProductionCompanyName = company
+            .BcSalesInvoiceGlCode = "41000"
+            .BcSalesInvoiceGlDescription = "Fruit sales"
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' bc-export url client-id secret company: one sales invoice (as myob-advance-export makes it) exported through
+    ''' BusinessCentralExport to the stand-in; the invoice is then marked exported and its despatch sent to accounts.
+    ''' </summary>
+    Public Function BusinessCentralExportCommand(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        If args.Length < 4 Then
+            Console.Error.WriteLine("usage: bc-export url client-id secret company")
+            Return 2
+        End If
+        UseBusinessCentral(sysArgs, args(0), args(1), args(2), args(3))
+
+        Dim invoiceId As Integer = MakeSalesInvoice(sysArgs, DateTime.Now.ToString("HHmmss"))
+        Dim rows As DataTable = SalesInvoiceLinesToExport(sysArgs, invoiceId)
+        Console.WriteLine("exporting invoice {0}: {1} line(s)", rows.Rows(0)("InvoiceNumber"), rows.Rows.Count)
+
+        Dim result As IMethodResult = New BusinessCentralExport(sysArgs).Export(rows)
+        If result.Result <> IMethodResult.MethodResultStatus.Successful Then
+            Console.Error.WriteLine("export failed: " & result.ErrorMessage)
+            Return 1
+        End If
+        Dim inv As New SalesInvoice(sysArgs)
+        Check(inv.OpenRecord(invoiceId))
+        Console.WriteLine("exported to {0}: sales invoice {1} Exported={2} at {3}, despatch SentToAccounts={4}", args(0), invoiceId,
+                          inv.Exported, inv.ExportedDateTime, inv.Despatch.SentToAccounts)
+        Return 0
+    End Function
+
+#End Region
+
     ''' <summary>The sales invoice lines of one invoice as the accounting export screen lists them (TypeId 1).</summary>
     Public Function SalesInvoiceLinesToExport(ByVal sysArgs As ISystemArguments, ByVal invoiceId As Integer) As DataTable
         Dim args As New vw_InvoiceLinesExport.FilterArguments

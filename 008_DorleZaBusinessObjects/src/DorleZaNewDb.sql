@@ -5095,3 +5095,35 @@ FROM [dbo].[SalesInvoiceLine] sil
   LEFT JOIN [dbo].[GSTRate] g ON g.[StartDate] <= si.[SalesInvoiceDate] AND g.[EndDate] >= si.[SalesInvoiceDate]
 WHERE sil.[DeletedDate] = '20991231' AND si.[DeletedDate] = '20991231';
 GO
+-- issue 24, BusinessCentralExport's sales invoices (010 BcSalesInvoice): the invoice headers it groups (one row per
+-- sales invoice line, filtered on UnitPrice) and the lines it sends. No table ties a sales invoice line to a
+-- sub-variety, so SubVarietyCode is NULL (the export then sends an empty PRODUCT dimension).
+CREATE VIEW [dbo].[vw_InvoiceLinesSales] AS
+SELECT si.[SalesInvioceID] AS [Id], d.[DespatchRef] AS [InvoiceNumber], c.[CustomerCode] AS [Code], o.[OrderDate],
+  si.[SalesInvoiceDate] AS [InvoiceDate], o.[PONumber] AS [ExternalDocumentNumber], t.[TraderCode], cur.[CurrencyCode],
+  f.[FacilityCode] AS [SourceFacilityCode], e.[EntityCode] AS [CustomerEntityCode], sil.[UnitPrice]
+FROM [dbo].[SalesInvoiceLine] sil
+  INNER JOIN [dbo].[SalesInvoice] si ON si.[SalesInvioceID] = sil.[SalesInvoiceID]
+  INNER JOIN [dbo].[Despatch] d ON d.[DespatchID] = si.[DespatchID]
+  INNER JOIN [dbo].[Order] o ON o.[OrderID] = d.[OrderID]
+  INNER JOIN [dbo].[Customer] c ON c.[CustomerID] = o.[CustomerID]
+  LEFT JOIN [dbo].[Trader] t ON t.[TraderId] = o.[TraderId]
+  LEFT JOIN [dbo].[Currency] cur ON cur.[CurrencyId] = o.[CurrencyId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = d.[SourceFacilityId]
+  LEFT JOIN [dbo].[Entity] e ON e.[EntityId] = c.[EntityID]
+WHERE sil.[DeletedDate] = '20991231' AND si.[DeletedDate] = '20991231';
+GO
+CREATE VIEW [dbo].[vw_BcInvoiceLineDimension] AS
+SELECT sil.[SalesInvoiceID] AS [SalesInvoiceId], CAST(NULL AS NVARCHAR(20)) AS [SubVarietyCode],
+  ab.[AccountingBranchCode], sm.[SupplierModuleCode], p.[ProductCode], p.[ProductDescription], sil.[Quantity],
+  sil.[UnitPrice] AS [PricePerUnit], u.[UnitOfMeasureCode]
+FROM [dbo].[SalesInvoiceLine] sil
+  INNER JOIN [dbo].[SalesInvoice] si ON si.[SalesInvioceID] = sil.[SalesInvoiceID]
+  INNER JOIN [dbo].[Despatch] d ON d.[DespatchID] = si.[DespatchID]
+  INNER JOIN [dbo].[Order] o ON o.[OrderID] = d.[OrderID]
+  INNER JOIN [dbo].[Product] p ON p.[ProductId] = sil.[ProductID]
+  LEFT JOIN [dbo].[AccountingBranch] ab ON ab.[AccountingBranchId] = p.[AccountingBranchId]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = o.[SupplierModuleId]
+  LEFT JOIN [dbo].[UnitOfMeasure] u ON u.[UnitOfMeasureId] = p.[DefaultUnitOfMeasureId]
+WHERE sil.[DeletedDate] = '20991231';
+GO

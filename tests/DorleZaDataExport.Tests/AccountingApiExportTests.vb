@@ -71,4 +71,42 @@ Public Class AccountingApiExportTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub BusinessCentralExportPostsEachSalesInvoiceAsATransactionAndMarksItExported()
+        Using ledger As New BusinessCentralStandIn.Server("http://127.0.0.1:0", "dorleza", "s3cret")
+            DorleZaExamples.Accounting.UseBusinessCentral(_sysArgs, ledger.Url, "dorleza", "s3cret", "Produce Co")
+            Dim invoiceId = DorleZaExamples.Accounting.MakeSalesInvoice(_sysArgs, "200001")
+
+            Dim result = New DorleZa.DataExport.BusinessCentralExport(_sysArgs).Export(DorleZaExamples.Accounting.SalesInvoiceLinesToExport(_sysArgs, invoiceId))
+
+            Assert.True(result.Result = IMethodResult.MethodResultStatus.Successful, result.ErrorMessage)
+            Dim sent = ledger.Records("Produce Co", "integrationTransactions").Single()
+            Assert.Equal("Sales Document", CStr(sent("type")))
+            Dim doc = Newtonsoft.Json.Linq.JObject.Parse(CStr(sent("payload")))
+            Assert.Equal({"S200001/1", "FC200001", "PO-200001"}, {"documentNumber", "sellToCustomerNumber", "externalDocumentNumber"}.Select(Function(k) CStr(doc(k))).ToArray())
+            Assert.Equal({"10000", "20000"}, doc("salesLines").Select(Function(l) CStr(l("lineNumber"))).ToArray())
+            Assert.Equal({"41000", "41000"}, doc("salesLines").Select(Function(l) CStr(l("number"))).ToArray())
+            Dim inv As New SalesInvoice(_sysArgs)
+            Assert.Equal(IMethodResult.MethodResultStatus.Success, inv.OpenRecord(invoiceId).Result)
+            Assert.True(inv.Exported)
+            Assert.True(inv.Despatch.SentToAccounts)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BusinessCentralExportFailsAndMarksNothingWhenTheTokenIsRefused()
+        Using ledger As New BusinessCentralStandIn.Server("http://127.0.0.1:0", "dorleza", "s3cret")
+            DorleZaExamples.Accounting.UseBusinessCentral(_sysArgs, ledger.Url, "dorleza", "wrong", "Produce Co")
+            Dim invoiceId = DorleZaExamples.Accounting.MakeSalesInvoice(_sysArgs, "200002")
+
+            Dim result = New DorleZa.DataExport.BusinessCentralExport(_sysArgs).Export(DorleZaExamples.Accounting.SalesInvoiceLinesToExport(_sysArgs, invoiceId))
+
+            Assert.Equal(IMethodResult.MethodResultStatus.Failed, result.Result)
+            Assert.Empty(ledger.Records("Produce Co", "integrationTransactions"))
+            Dim inv As New SalesInvoice(_sysArgs)
+            Assert.Equal(IMethodResult.MethodResultStatus.Success, inv.OpenRecord(invoiceId).Result)
+            Assert.False(inv.Exported)
+        End Using
+    End Sub
+
 End Class

@@ -5064,3 +5064,64 @@ GO
 INSERT INTO [dbo].[UnitOfMeasure] ([UnitOfMeasureId], [UnitOfMeasureCode], [UnitOfMeasureDescription]) VALUES
   (1, 'Kgs', 'Kgs'), (2, 'Unit', 'Unit'), (3, 'Bin', 'Bin'), (4, 'Tonnes', 'Tonnes');
 GO
+-- issue 24, MyobAdvanceExport (010): the sales invoice lines (TypeId 1) that the accounting export reads back by Id.
+-- The invoice number is the despatch's reference (as the sales invoice report prints it); account and sub-account are
+-- the product's accounting branch and sub-branch, as the purchase order group rows take theirs.
+CREATE VIEW [dbo].[vw_InvoiceLinesExport] AS
+SELECT si.[SalesInvioceID] AS [Id], d.[DespatchRef] AS [InvoiceNumber], si.[SalesInvoiceDate] AS [InvoiceDate],
+  p.[ProductCode], p.[ProductDescription], sil.[Quantity], sil.[UnitPrice], ISNULL(ol.[GSTApplicable], 0) AS [GSTApplicable],
+  sil.[Quantity] * sil.[UnitPrice] AS [Amount], c.[CustomerCode] AS [Code], CAST(0 AS BIT) AS [Selected],
+  1 AS [TypeId], 'Sales Invoice' AS [Type], o.[OrderNumber] AS [Reference], c.[DebtorId], dt.[DebtorCode] AS [Debtor],
+  -1 AS [SupplierId], 'N/A' AS [Supplier], c.[CustomerID] AS [CustomerId], c.[CustomerDescription] AS [Customer],
+  si.[Exported], p.[GSTApplicable] AS [GstApplicableProduct],
+  CASE WHEN ol.[GSTApplicable] = 1 AND p.[GSTApplicable] = 1 THEN sil.[Quantity] * sil.[UnitPrice] * ISNULL(g.[Rate], 0) / 100 ELSE 0 END AS [GstAmount],
+  ISNULL(m.[ExcludeFromAccountingExport], 0) AS [ExcludeFromAccountingExport], o.[OrderID], o.[OrderNumber], o.[OrderDate],
+  c.[GenerateSingleSalesInvoice], o.[PONumber], ab.[AccountingBranchCode] AS [Account],
+  ab.[AccountingBranchDescription] AS [AccountDescription], asb.[AccountingBranchCode] AS [SubAccount], c.[BranchCode] AS [Branch],
+  ol.[OrderUnitTypeID], ol.[LineNumber], c.[GLCode]
+FROM [dbo].[SalesInvoiceLine] sil
+  INNER JOIN [dbo].[SalesInvoice] si ON si.[SalesInvioceID] = sil.[SalesInvoiceID]
+  INNER JOIN [dbo].[Despatch] d ON d.[DespatchID] = si.[DespatchID]
+  INNER JOIN [dbo].[Order] o ON o.[OrderID] = d.[OrderID]
+  INNER JOIN [dbo].[Customer] c ON c.[CustomerID] = o.[CustomerID]
+  INNER JOIN [dbo].[Product] p ON p.[ProductId] = sil.[ProductID]
+  LEFT JOIN [dbo].[OrderLine] ol ON ol.[OrderLineID] = sil.[OrderLineId]
+  LEFT JOIN [dbo].[Debtor] dt ON dt.[DebtorId] = c.[DebtorId]
+  LEFT JOIN [dbo].[Marketer] m ON m.[MarketerId] = o.[MarketerId]
+  LEFT JOIN [dbo].[AccountingBranch] ab ON ab.[AccountingBranchId] = p.[AccountingBranchId]
+  LEFT JOIN [dbo].[AccountingBranch] asb ON asb.[AccountingBranchId] = p.[AccountingSubBranchId]
+  LEFT JOIN [dbo].[GSTRate] g ON g.[StartDate] <= si.[SalesInvoiceDate] AND g.[EndDate] >= si.[SalesInvoiceDate]
+WHERE sil.[DeletedDate] = '20991231' AND si.[DeletedDate] = '20991231';
+GO
+-- issue 24, BusinessCentralExport's sales invoices (010 BcSalesInvoice): the invoice headers it groups (one row per
+-- sales invoice line, filtered on UnitPrice) and the lines it sends. No table ties a sales invoice line to a
+-- sub-variety, so SubVarietyCode is NULL (the export then sends an empty PRODUCT dimension).
+CREATE VIEW [dbo].[vw_InvoiceLinesSales] AS
+SELECT si.[SalesInvioceID] AS [Id], d.[DespatchRef] AS [InvoiceNumber], c.[CustomerCode] AS [Code], o.[OrderDate],
+  si.[SalesInvoiceDate] AS [InvoiceDate], o.[PONumber] AS [ExternalDocumentNumber], t.[TraderCode], cur.[CurrencyCode],
+  f.[FacilityCode] AS [SourceFacilityCode], e.[EntityCode] AS [CustomerEntityCode], sil.[UnitPrice]
+FROM [dbo].[SalesInvoiceLine] sil
+  INNER JOIN [dbo].[SalesInvoice] si ON si.[SalesInvioceID] = sil.[SalesInvoiceID]
+  INNER JOIN [dbo].[Despatch] d ON d.[DespatchID] = si.[DespatchID]
+  INNER JOIN [dbo].[Order] o ON o.[OrderID] = d.[OrderID]
+  INNER JOIN [dbo].[Customer] c ON c.[CustomerID] = o.[CustomerID]
+  LEFT JOIN [dbo].[Trader] t ON t.[TraderId] = o.[TraderId]
+  LEFT JOIN [dbo].[Currency] cur ON cur.[CurrencyId] = o.[CurrencyId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = d.[SourceFacilityId]
+  LEFT JOIN [dbo].[Entity] e ON e.[EntityId] = c.[EntityID]
+WHERE sil.[DeletedDate] = '20991231' AND si.[DeletedDate] = '20991231';
+GO
+CREATE VIEW [dbo].[vw_BcInvoiceLineDimension] AS
+SELECT sil.[SalesInvoiceID] AS [SalesInvoiceId], CAST(NULL AS NVARCHAR(20)) AS [SubVarietyCode],
+  ab.[AccountingBranchCode], sm.[SupplierModuleCode], p.[ProductCode], p.[ProductDescription], sil.[Quantity],
+  sil.[UnitPrice] AS [PricePerUnit], u.[UnitOfMeasureCode]
+FROM [dbo].[SalesInvoiceLine] sil
+  INNER JOIN [dbo].[SalesInvoice] si ON si.[SalesInvioceID] = sil.[SalesInvoiceID]
+  INNER JOIN [dbo].[Despatch] d ON d.[DespatchID] = si.[DespatchID]
+  INNER JOIN [dbo].[Order] o ON o.[OrderID] = d.[OrderID]
+  INNER JOIN [dbo].[Product] p ON p.[ProductId] = sil.[ProductID]
+  LEFT JOIN [dbo].[AccountingBranch] ab ON ab.[AccountingBranchId] = p.[AccountingBranchId]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = o.[SupplierModuleId]
+  LEFT JOIN [dbo].[UnitOfMeasure] u ON u.[UnitOfMeasureId] = p.[DefaultUnitOfMeasureId]
+WHERE sil.[DeletedDate] = '20991231';
+GO

@@ -1436,13 +1436,17 @@ Public Class CommsMethod
 
 #Region " Enums "
 
+  ''' <summary>
+  ''' StarNet and TCPIPNetwork are the EvdaNia (2) and DraraVio (3) that a grader's CommsMethodId holds:
+  ''' the printing station cache takes 2 (printers by Evdania id) and 3 (printers by IP address) only.
+  ''' </summary>
   Public Enum CommsMethodIndex
     Undefined
     Standard
     EvdaNia
     DraraVio
-    StarNet = 4 ' value not given by any caller
-    TCPIPNetwork = 5 ' value not given by any caller
+    StarNet = EvdaNia
+    TCPIPNetwork = DraraVio
 
   End Enum
 

@@ -117,6 +117,7 @@ namespace SqlServerStandIn
             switch (w0)
             {
                 case "SELECT": case "WITH": Select(t); return;
+                case "INSERT" when w1 == "BULK": BulkInsert(t); return;
                 case "INSERT": case "UPDATE": case "DELETE": Dml(t); return;
                 case "TRUNCATE": Exec(Tr(t)); if (_tranCount > 0) Exec("START TRANSACTION"); Done(0, 0); return;
                 case "DECLARE": Declare(t); return;
@@ -399,6 +400,15 @@ namespace SqlServerStandIn
                             }
                         }
                         RunNested(Convert.ToString(Eval(args[0])), vars);
+                        return;
+                    }
+                case "sp_tablecollations_100": case "sp_tablecollations_90":
+                    {
+                        // SqlBulkCopy reads the destination's columns in order from it; no column has a collation of its own.
+                        var p = SplitObjectName(Convert.ToString(Eval(args[0])));
+                        using (var c = Command("SELECT ORDINAL_POSITION AS colid, COLUMN_NAME AS name, CAST(NULL AS BINARY(5)) AS tds_collation, CAST(NULL AS CHAR(128)) AS collation_name"
+                            + " FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = " + Lit(Db(p[0], p[1])) + " AND TABLE_NAME = " + Lit(p[2].ToLowerInvariant()) + " ORDER BY ORDINAL_POSITION"))
+                        using (var rd = c.ExecuteReader()) SendResults(rd);
                         return;
                     }
                 case "sp_helpfile":

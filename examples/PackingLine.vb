@@ -117,7 +117,7 @@ Public Module PackingLine
         Using cmd = sysArgs.Db.GetSqlStringCommand(String.Format("INSERT INTO [dbo].[{0}] ({1}) VALUES (@{2}); SELECT CAST(SCOPE_IDENTITY() AS INT)",
                                                                  table, String.Join(", ", columns), String.Join(", @", columns)))
             For i As Integer = 0 To columnsAndValues.Length - 1 Step 2
-                sysArgs.Db.AddInParameter(cmd, CStr(columnsAndValues(i)), If(TypeOf columnsAndValues(i + 1) Is Integer, DbType.Int32, DbType.String), columnsAndValues(i + 1))
+                sysArgs.Db.AddInParameter(cmd, CStr(columnsAndValues(i)), If(TypeOf columnsAndValues(i + 1) Is Integer, DbType.Int32, If(TypeOf columnsAndValues(i + 1) Is Decimal, DbType.Decimal, DbType.String)), columnsAndValues(i + 1))
             Next
             Return CInt(sysArgs.Db.ExecuteScalar(cmd))
         End Using

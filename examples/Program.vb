@@ -11,7 +11,8 @@ Public Module Program
     Private ReadOnly Commands As New Dictionary(Of String, Func(Of ISystemArguments, String(), Integer))(StringComparer.OrdinalIgnoreCase) From {
         {"print-label", AddressOf PackingLine.PrintLabel},
         {"scale-weight", AddressOf PackingLine.ScaleWeight},
-        {"payment", AddressOf Payments.Payment}
+        {"payment", AddressOf Payments.Payment},
+        {"profit-and-loss", AddressOf ProfitAndLoss.Calculate}
     }
 
     Public Function Main(ByVal args() As String) As Integer

@@ -5066,3 +5066,22 @@ GO
 INSERT INTO [dbo].[UnitOfMeasure] ([UnitOfMeasureId], [UnitOfMeasureCode], [UnitOfMeasureDescription]) VALUES
   (1, 'Kgs', 'Kgs'), (2, 'Unit', 'Unit'), (3, 'Bin', 'Bin'), (4, 'Tonnes', 'Tonnes');
 GO
+-- issue 20 / 014 profit and loss (ProfitAndLossProcessQueueHelper, its payment account costs step:
+-- PaymentAccountCostCalculator reads what each payment account sold): the despatch product summaries with their
+-- product, despatch, order, customer and planting; sold kg and units are the summary's Weight and Quantity, TCEs its
+-- Quantity at the product's TCE.
+CREATE VIEW [dbo].[vw_PaymentAccountCostCalculation] AS
+SELECT S.PaymentAccountId, S.Weight AS KgSold, S.Quantity * P.TCE AS TceSold, P.BrandID, O.MarketerId, P.GradeId,
+  P.GrowingMethodId, P.PackTypeId, S.HarvestDate, S.PackedOnDate, P.ProductSizeId, P.ItemBrandId, P.FruitLabelId,
+  P.HandlingUnitId, M.SupplierId, P.ProductGroupID, PL.SeasonId, S.Quantity AS SoldUnits, S.RequiresCostRecalculation,
+  S.DespatchProductSummaryId, S.DespatchID, PL.SubVarietyId, P.VarietyId, P.ProduceId, O.CustomerID, C.CustomerGroupID,
+  O.OrderDate, D.DespatchDate, H.HandlingUnitTypeId
+FROM [dbo].[DespatchProductSummary] AS S INNER JOIN [dbo].[Product] AS P ON S.ProductId = P.ProductId
+  INNER JOIN [dbo].[HandlingUnit] AS H ON P.HandlingUnitId = H.HandlingUnitId
+  INNER JOIN [dbo].[Despatch] AS D ON S.DespatchID = D.DespatchID
+  LEFT OUTER JOIN [dbo].[Order] AS O ON D.OrderID = O.OrderID
+  LEFT OUTER JOIN [dbo].[Customer] AS C ON O.CustomerID = C.CustomerID
+  LEFT OUTER JOIN [dbo].[Batch] AS B ON S.InwardsBatchId = B.BatchId
+  LEFT OUTER JOIN [dbo].[Planting] AS PL ON B.PlantingId = PL.PlantingId
+  LEFT OUTER JOIN [dbo].[SupplierModule] AS M ON PL.SupplierModuleId = M.SupplierModuleId
+GO

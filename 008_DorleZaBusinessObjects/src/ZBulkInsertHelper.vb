@@ -176,7 +176,8 @@ Public Class ZBulkInsertHelper
         Me._sysArgs.ObjectEvents.ObjectChanged(Me._object.GetType.Name, IObjectEvents.zalbeRexAction.autoSave, Nothing)
       End If
 
-      Return New MethodResult
+      ' Success, not None: a transaction wrapper (Util.WrapActionInTransaction) rolls back on any other result.
+      Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
     Catch ex As Exception
       ' Exceptions are returned as a result, not rethrown, so callers must check it.

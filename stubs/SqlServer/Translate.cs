@@ -343,6 +343,9 @@ namespace SqlServerStandIn
             stringy = up != null && StringFunctions.Contains(up);
             var args = Tsql.SplitCommas(kids);
             Func<int, string> a = k => Tr(args[k]);
+            // A date given as a number (a literal, a DATEDIFF) is that many days after 1900-01-01, as SQL Server reads it:
+            // DATEADD(dd, 0, DATEDIFF(dd, 0, x)) is the day of x.
+            Func<int, string> date = k => (args[k].Count == 1 && args[k][0].Kind == K.Num) || (args[k].Count == 2 && args[k][0].Is("DATEDIFF") && args[k][1].Kind == K.Paren) ? "TIMESTAMPADD(DAY, " + a(k) + ", TIMESTAMP'1900-01-01 00:00:00')" : a(k);
             Action<int> need = k => { if (args.Count != k) throw new SqlError(174, "The " + name.ToLowerInvariant() + " function requires " + k + " argument(s)."); };
             switch (up)
             {
@@ -364,13 +367,13 @@ namespace SqlServerStandIn
                     {
                         need(3);
                         string unit = DatePart(args[0]);
-                        if (unit == "MILLISECOND") return "TIMESTAMPADD(MICROSECOND, (" + a(1) + ") * 1000, " + a(2) + ")";
-                        return "TIMESTAMPADD(" + (unit == "DAYOFYEAR" || unit == "WEEKDAY" ? "DAY" : unit) + ", " + a(1) + ", " + a(2) + ")";
+                        if (unit == "MILLISECOND") return "TIMESTAMPADD(MICROSECOND, (" + a(1) + ") * 1000, " + date(2) + ")";
+                        return "TIMESTAMPADD(" + (unit == "DAYOFYEAR" || unit == "WEEKDAY" ? "DAY" : unit) + ", " + a(1) + ", " + date(2) + ")";
                     }
                 case "DATEDIFF":
                     {
                         need(3);
-                        string unit = DatePart(args[0]), x = a(1), y = a(2);
+                        string unit = DatePart(args[0]), x = date(1), y = date(2);
                         switch (unit)
                         {
                             case "YEAR": return "(YEAR(" + y + ") - YEAR(" + x + "))";

@@ -12,7 +12,9 @@ Public Module Program
         {"print-label", AddressOf PackingLine.PrintLabel},
         {"scale-weight", AddressOf PackingLine.ScaleWeight},
         {"payment", AddressOf Payments.Payment},
-        {"profit-and-loss", AddressOf ProfitAndLoss.Calculate}
+        {"profit-and-loss", AddressOf ProfitAndLoss.Calculate},
+        {"despatch-documents", AddressOf Documents.DespatchDocuments},
+        {"packout-report", AddressOf Documents.PackoutReport}
     }
 
     Public Function Main(ByVal args() As String) As Integer

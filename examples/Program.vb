@@ -10,7 +10,13 @@ Public Module Program
     ''' <summary>The commands by name; each takes the system arguments and its own arguments, and returns the exit code.</summary>
     Private ReadOnly Commands As New Dictionary(Of String, Func(Of ISystemArguments, String(), Integer))(StringComparer.OrdinalIgnoreCase) From {
         {"myob-advance-export", AddressOf Accounting.MyobAdvanceExportCommand},
-        {"bc-export", AddressOf Accounting.BusinessCentralExportCommand}
+        {"bc-export", AddressOf Accounting.BusinessCentralExportCommand},
+        {"print-label", AddressOf PackingLine.PrintLabel},
+        {"scale-weight", AddressOf PackingLine.ScaleWeight},
+        {"payment", AddressOf Payments.Payment},
+        {"profit-and-loss", AddressOf ProfitAndLoss.Calculate},
+        {"despatch-documents", AddressOf Documents.DespatchDocuments},
+        {"packout-report", AddressOf Documents.PackoutReport}
     }
 
     Public Function Main(ByVal args() As String) As Integer

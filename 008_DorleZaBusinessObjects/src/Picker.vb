@@ -1858,8 +1858,8 @@ Public Class Picker
 
     ''' <summary>
     ''' Returns one more than the highest PickerCode read as an integer, across all seasons. For
-    ''' example, codes 101 and 205 give "206". Any failure returns "", for example a code that SQL
-    ''' Server cannot cast to INT, or no rows at all, which makes MAX return NULL.
+    ''' example, codes 101 and 205 give "206", and no pickers at all give "1". Any failure returns "",
+    ''' for example a code that SQL Server cannot cast to INT.
     ''' </summary>
     Public Function GetNextPickerCode() As String
         Dim NextCode As Integer
@@ -1875,7 +1875,7 @@ Public Class Picker
 
             Dim whereSql As String = CreateWhereFromArrayList(filterArgs)
             Using oDbCommand As DbCommand = CreateCommand(mDb, mDbTransaction, filterArgs, selectSql, whereSql, groupBySql, orderBySql)
-                NextCode = CInt(ExecuteDataTable(mSysArgs, mDbTransaction, oDbCommand).Rows(0)("PickerCode")) + 1
+                NextCode = ExecuteDataTable(mSysArgs, mDbTransaction, oDbCommand).Rows(0).NzInt("PickerCode") + 1
                 Return NextCode.ToString
             End Using
         Catch ex As Exception

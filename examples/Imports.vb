@@ -1,0 +1,76 @@
+Imports DorleZa.BusinessObjects
+Imports DorleZa.DataImport
+
+''' <summary>
+''' The 011 imports (picker file, order file, custom file) and 008's inwards receipt importer, each doing
+''' what its screen does: choose the importer, hand it the file and the records picked on the screen, and
+''' show what comes back. The records a screen would offer for picking are made here when the catalog
+''' lacks them (by code, once).
+''' </summary>
+Public Module ImportExamples
+
+    ''' <summary>
+    ''' picker-import file season group: the Montage picker file into the pickers of a payroll season and
+    ''' picker group (PickerImportFactory.GetPickerImporter); prints the table the importer returns.
+    ''' </summary>
+    Public Function PickerImport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim season As New PayrollSeason(sysArgs)
+        If Not season.OpenRecordByPayrollSeasonCode(args(1)).IsSuccessful Then
+            season.AddNew()
+            season.PayrollSeasonCode = args(1)
+            season.PayrollSeasonStartDate = New Date(Now.Year, 1, 1)
+            season.PayrollSeasonEndDate = New Date(Now.Year, 12, 31)
+            season.SaveRecord().ThrowIfError()
+        End If
+        Dim group As New PickerGroup(sysArgs)
+        If Not group.OpenRecordByPickerGroupCode(args(2)).IsSuccessful Then
+            group.AddNew()
+            group.PickerGroupCode = args(2)
+            group.PickerGroupDescription = args(2)
+            group.SaveRecord().ThrowIfError()
+        End If
+
+        Dim importer As IPickerImport = PickerImportFactory.GetPickerImporter(sysArgs, PayrollExportFormat.PayrollExportFormatIndex.Montage)
+        Dim result As DataTable = importer.ImportPickerData(args(0), CInt(season.ID), CInt(group.ID))
+        For Each row As DataRow In result.Rows
+            Console.WriteLine(String.Join(" | ", row.ItemArray))
+        Next
+        Return If(result.AsEnumerable().All(Function(r) r.NzStr("ImportResult") = "Picker record saved"), 0, 1)
+    End Function
+
+    ''' <summary>
+    ''' custom-file-import format file: a file read by its custom file format (CSV or Excel, its mappings
+    ''' naming the file's columns) and handed to the importer of the format's import method
+    ''' (CustomFileImportFactory.GetImporterInstance). The example's formats ALTPALCSV and ALTPALXLS update
+    ''' alternate pallet numbers; its pallets 880000101 and 880000102 are made in PH1 when missing.
+    ''' </summary>
+    Public Function CustomFileImport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim format As New CustomFileFormat(sysArgs)
+        If Not format.OpenRecordByCustomFileFormatCode(args(0)).IsSuccessful Then
+            Dim excel As Boolean = args(0).EndsWith("XLS")
+            format.AddNew()
+            format.CustomFileFormatCode = args(0)
+            format.CustomFileFormatDescription = "Alternate pallet numbers"
+            format.CustomFileFormatImportMethodId = CustomFileFormatImportMethod.CustomFileFormatImportMethodIndex.AlternatePalletNumberUpdate
+            format.CustomFileFormatFileTypeId = If(excel, CustomFileFormatFileType.CustomFileFormatFileTypeIndex.Excel, CustomFileFormatFileType.CustomFileFormatFileTypeIndex.Csv)
+            format.CustomFileFormatTypeId = CustomFileFormatType.CustomFileFormatTypeIndex.Import
+            format.ExcelSheetName = "Pallets"
+            format.RowOffset = If(excel, 1, 0)
+            format.SaveRecord().ThrowIfError()
+            For Each mapping In {({"Pallet No", "PalletNumber"}), ({"Alt Pallet No", "AlternatePalletNumber"})}
+                Dim row As New CustomFileFormatMapping(sysArgs) With {.CustomFileFormatId = CInt(format.ID), .ColumnName = mapping(0), .ImportFieldName = mapping(1)}
+                row.SaveRecord().ThrowIfError()
+            Next
+            Dim site As Facility = ExampleRecords.FacilityWithPacker(sysArgs, "PH1")
+            ExampleRecords.PalletInStore(sysArgs, "880000101", CInt(site.ID))
+            ExampleRecords.PalletInStore(sysArgs, "880000102", CInt(site.ID))
+        End If
+
+        Dim importer As ICustomFileImport = CustomFileImportFactory.GetImporterInstance(sysArgs, format.CustomFileFormatImportMethodId)
+        importer.OnLogReceived = Sub(message) Console.WriteLine(message)
+        Dim result As IMethodResult = importer.ImportFile(format, args(1))
+        Console.WriteLine(If(result.IsSuccessful, result.SuccessMessage, result.ErrorMessage & result.ToValidationString()))
+        Return If(result.IsSuccessful, 0, 1)
+    End Function
+
+End Module

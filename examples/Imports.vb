@@ -73,4 +73,54 @@ Public Module ImportExamples
         Return If(result.IsSuccessful, 0, 1)
     End Function
 
+    ''' <summary>
+    ''' receipt-import file: an inwards receipt for supplier SUP1 into facility PH1 (008's
+    ''' InwardsReceiptImporter): a workbook's ZSHIP_CM sheet (format 1, ImportFile) or a SollaRex XML file
+    ''' (format 2, LoadImportXMLData, then ImportXML with the mapping it resolved). The supplier and products
+    ''' that the files name come from receipt-master.sql beside the file when the catalog lacks SUP1. Prints
+    ''' what the importer reported and the receipt's pallets and packs.
+    ''' </summary>
+    Public Function ReceiptImport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim supplier As New Supplier(sysArgs)
+        If Not supplier.OpenRecordBySupplierCode("SUP1").IsSuccessful Then
+            Dim script As String = IO.File.ReadAllText(IO.Path.Combine(IO.Path.GetDirectoryName(args(0)), "receipt-master.sql"))
+            For Each statement In Text.RegularExpressions.Regex.Split(script, "^GO\s*$", Text.RegularExpressions.RegexOptions.Multiline)
+                If statement.Contains("INSERT") Then sysArgs.Db.ExecuteNonQuery(sysArgs.Db.GetSqlStringCommand(statement))
+            Next
+            supplier.OpenRecordBySupplierCode("SUP1").ThrowIfError()
+        End If
+        Dim site As Facility = ExampleRecords.FacilityWithPacker(sysArgs, "PH1")
+
+        Dim reported As New List(Of IMethodResult)
+        Dim xml As Boolean = args(0).EndsWith(".xml", StringComparison.OrdinalIgnoreCase)
+        Dim importer As New InwardsReceiptImporter(sysArgs, If(xml, 2, 1))
+        AddHandler importer.ImportError, Sub(result) reported.Add(result)
+        AddHandler importer.ProcessError, Sub(result) reported.Add(result)
+        If xml Then
+            Dim mapping As DataSet = Nothing
+            AddHandler importer.ImportDataToFix, Sub(data) mapping = data
+            importer.Init(CInt(site.ID))
+            If importer.LoadImportXMLData(args(0), importer).IsSuccessful Then importer.ImportXML(2, args(0), mapping)
+        Else
+            importer.Init(CInt(supplier.ID), CInt(site.ID))
+            importer.ImportFile(args(0))
+        End If
+        For Each result In reported
+            Console.WriteLine($"{result.Result}: {result.ErrorMessage}")
+        Next
+
+        Using command = sysArgs.Db.GetSqlStringCommand(
+            "SELECT r.InwardsReceiptNumber, r.ExternalLoadRef, p.PalletNumber, p.FacilityId, COUNT(k.PackID) AS Packs " &
+            "FROM InwardsReceipt r JOIN InwardsReceiptPallet rp ON rp.InwardsReceiptId = r.InwardsReceiptId " &
+            "JOIN Pallet p ON p.PalletId = rp.PalletId LEFT JOIN Pack k ON k.PalletID = p.PalletId " &
+            "WHERE r.ImportFileName = @file GROUP BY r.InwardsReceiptNumber, r.ExternalLoadRef, p.PalletNumber, p.FacilityId")
+            sysArgs.Db.AddInParameter(command, "@file", DbType.String, IO.Path.GetFileName(args(0)))
+            Dim written As DataTable = sysArgs.Db.ExecuteDataSet(command).Tables(0)
+            For Each row As DataRow In written.Rows
+                Console.WriteLine($"receipt {row("InwardsReceiptNumber")} ({row("ExternalLoadRef")}): pallet {row("PalletNumber")} in facility {row("FacilityId")}, {row("Packs")} packs")
+            Next
+            Return If(written.Rows.Count > 0 AndAlso reported.All(Function(r) r.IsSuccessful), 0, 1)
+        End Using
+    End Function
+
 End Module

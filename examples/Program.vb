@@ -10,7 +10,8 @@ Public Module Program
     ''' <summary>The commands by name; each takes the system arguments and its own arguments, and returns the exit code.</summary>
     Private ReadOnly Commands As New Dictionary(Of String, Func(Of ISystemArguments, String(), Integer))(StringComparer.OrdinalIgnoreCase) From {
         {"picker-import", AddressOf ImportExamples.PickerImport},
-        {"custom-file-import", AddressOf ImportExamples.CustomFileImport}
+        {"custom-file-import", AddressOf ImportExamples.CustomFileImport},
+        {"receipt-import", AddressOf ImportExamples.ReceiptImport}
     }
 
     Public Function Main(ByVal args() As String) As Integer

@@ -203,7 +203,10 @@ Public Class DorleZaConstants
     ''' values and a "TTnn_" member is nn; for the other members no code states the stored id, so they are numbered
     ''' from 100 and members spelt alike (Dispatch/Despatch, with or without "_") share one value. CreatePallet and
     ''' CreatePacks, which Pallet.CreateNewPallet and Pack's receipting use, are the NewPallet and NewPack that
-    ''' TransactionManager.Process handles.
+    ''' TransactionManager.Process handles; so is PackRunClosed, with which Pallet.CreateNewPallets makes a receipt's
+    ''' pallets. Receipt (the receipt importer's and InwardsReceipt's packs moved onto pallets) is PalletisePack,
+    ''' and ReceivePalletsToFacility (ReceiptPalletToFacility's pallets and packs linked to the receipt and put in
+    ''' its facility) is NewReceipt.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -389,7 +392,7 @@ Public Class DorleZaConstants
         PackReworkedOnPallet = 266
         PackReworkedStore = 267
         PackrunAllocate = 268
-        PackRunClosed = 269
+        PackRunClosed = NewPallet
         PackrunDeallocate = 270
         PackRunOffLine = 271
         PackRunTip = 272
@@ -460,13 +463,13 @@ Public Class DorleZaConstants
         ptPackagingMaterialReceipt = 330
         Re_Activate_Pack = 331
         ReAssignPack = 332
-        Receipt = 333
+        Receipt = PalletisePack
         ReceiptAmendment = 11
         ReceiptBin = 334
         ReceiptPackaging = 335
         ReceiptSupplyPackaging = 336
         ReceiveInwardsRecieptTransaction = 337
-        ReceivePalletsToFacility = 338
+        ReceivePalletsToFacility = NewReceipt
         ReinstatePack = 339
         ReinstatePacksOnScreen = 340
         ReinstatePalletLine = 341

@@ -85,7 +85,7 @@ Public Class BulkTransactionManager
         If bulkTransType <> BulkTransactionType.Insert Then Return BulkInsert(baseBusinessClasses, bulkTransType)
 
         _busObjHelper = New BusinessObjectHelper(_sysArgs, baseBusinessClasses.FirstOrDefault.ClassNameAsWords.Replace(" ", ""))
-        Dim dt = CType(_busObjHelper.DynamicFunction("GetDatatableForBulkInsert", New Type() {}, BindingFlags.Instance Or BindingFlags.Public, New Object() {}), DataTable)
+        Dim dt = CType(_busObjHelper.DynamicFunction("GetDataTableForBulkInsert", New Type() {}, BindingFlags.Instance Or BindingFlags.Public, New Object() {}), DataTable)
         Dim validateErrors As List(Of IValidateRecordResult)
         For Each busObj As IBulkTransactionClass In baseBusinessClasses
             ' The first record that fails validation ends the call with its errors, before
@@ -133,7 +133,9 @@ Public Class BulkTransactionManager
             For Each busObj As IBulkTransactionClass In baseBusinessClasses
                 lookup = New List(Of Object)
                 For Each field In uniqueFields
-                    lookup.Add(_busObjHelper.Item(busObj, field.Key))
+                    ' The lookup fields are column names (Pack's PackNumber is its LookupField property), so
+                    ' the value is read from the record's row.
+                    lookup.Add(CType(_busObjHelper.GetDynamicField(busObj, BindingFlags.Instance Or BindingFlags.NonPublic, "mDataRow"), DataRow)(field.Key))
                 Next
                 ' If no row matches, row is Nothing. The next line then fails and is reported
                 ' through the general catch.

@@ -889,12 +889,12 @@ Public Class InwardsReceiptImporter
             newRow("POHeader_Id") = r("POHeader_Id")
 
             ' Descriptions must match exactly. When several objects share a description, the first
-            ' one wins.
+            ' one wins. Handling units and grades keep theirs in DescriptionField.
             filters.VarietyId("=") = GetBusinessObjectIdByDesc(varieties, "VarietyDescription", r(ProdFieldName), -1)
             newRow("VarietyId") = filters.VarietyId("=")
-            filters.HandlingUnitId("=") = GetBusinessObjectIdByDesc(handlingUnits, "HandlingUnitDescription", r(UnitFieldName), -1)
+            filters.HandlingUnitId("=") = GetBusinessObjectIdByDesc(handlingUnits, "DescriptionField", r(UnitFieldName), -1)
             newRow("HandlingUnitId") = filters.HandlingUnitId("=")
-            filters.GradeId("=") = GetBusinessObjectIdByDesc(grades, "GradeDescription", r(GradeFieldName), -1)
+            filters.GradeId("=") = GetBusinessObjectIdByDesc(grades, "DescriptionField", r(GradeFieldName), -1)
             newRow("GradeId") = filters.GradeId("=")
 
             filters.ProductSizeId("=") = GetProductSizeId(r(SizeFieldName), filters.VarietyId("="))
@@ -1598,11 +1598,11 @@ Public Class InwardsReceiptImporter
     End Function
 
     ''' <summary>
-    ''' This is the same as GetBatchId, but the packer is taken from the receipt passed in.
+    ''' This is the same as GetBatchId, but the receipt date and packer are taken from the receipt passed in.
     ''' </summary>
     Private Function GetBCBatchId(ByVal plantingId As Integer, ByVal inwardsReceipt As InwardsReceipt) As Integer
         Dim batchId As Integer
-        Dim result As IMethodResult = Batch.CreateBatch(_sysArgs, plantingId, _inwardsReceipt.ReceiptedDate, inwardsReceipt.DestinationFacility.PackerId, batchId, _dbTrans)
+        Dim result As IMethodResult = Batch.CreateBatch(_sysArgs, plantingId, inwardsReceipt.ReceiptedDate, inwardsReceipt.DestinationFacility.PackerId, batchId, _dbTrans)
         If result.Result <> IMethodResult.MethodResultStatus.Success Then
             Throw New ApplicationException(String.Format("Unable to create batch record : {0}", result.ErrorMessage))
         End If

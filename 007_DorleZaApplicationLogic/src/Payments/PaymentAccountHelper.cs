@@ -77,7 +77,7 @@ namespace DorleZa.ApplicationLogic.Payments
                 return new MethodResult(ex);
             }
 
-            return new MethodResult();
+            return new MethodResult(IMethodResult.MethodResultStatus.Success);
         }
 
         public static int FindBestMatchingPaymentAccountId(OperationalCostCharacteristicComparer comparer, List<CharacteristicMapping> mappings, DataRow row)
@@ -191,7 +191,7 @@ namespace DorleZa.ApplicationLogic.Payments
 
             if (!regBo.UsePaymentAccounts)
             {
-                return new MethodResult();
+                return new MethodResult(IMethodResult.MethodResultStatus.Success);
             }
            
             return AllocateReceiptedPacksToPaymentAccount(notification.SysArgs, notification.DbTrans, notification.PackIds.AsList());

@@ -77,18 +77,13 @@ Public Module ImportExamples
     ''' receipt-import file: an inwards receipt for supplier SUP1 into facility PH1 (008's
     ''' InwardsReceiptImporter): a workbook's ZSHIP_CM sheet (format 1, ImportFile) or a SollaRex XML file
     ''' (format 2, LoadImportXMLData, then ImportXML with the mapping it resolved). The supplier and products
-    ''' that the files name come from receipt-master.sql beside the file when the catalog lacks SUP1. Prints
+    ''' that the files name come from master.sql beside the file (ExampleRecords.Master). Prints
     ''' what the importer reported and the receipt's pallets and packs.
     ''' </summary>
     Public Function ReceiptImport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        ExampleRecords.Master(sysArgs, IO.Path.GetDirectoryName(args(0)))
         Dim supplier As New Supplier(sysArgs)
-        If Not supplier.OpenRecordBySupplierCode("SUP1").IsSuccessful Then
-            Dim script As String = IO.File.ReadAllText(IO.Path.Combine(IO.Path.GetDirectoryName(args(0)), "receipt-master.sql"))
-            For Each statement In Text.RegularExpressions.Regex.Split(script, "^GO\s*$", Text.RegularExpressions.RegexOptions.Multiline)
-                If statement.Contains("INSERT") Then sysArgs.Db.ExecuteNonQuery(sysArgs.Db.GetSqlStringCommand(statement))
-            Next
-            supplier.OpenRecordBySupplierCode("SUP1").ThrowIfError()
-        End If
+        supplier.OpenRecordBySupplierCode("SUP1").ThrowIfError()
         Dim site As Facility = ExampleRecords.FacilityWithPacker(sysArgs, "PH1")
 
         Dim reported As New List(Of IMethodResult)
@@ -106,7 +101,7 @@ Public Module ImportExamples
             importer.ImportFile(args(0))
         End If
         For Each result In reported
-            Console.WriteLine($"{result.Result}: {result.ErrorMessage}")
+            Console.WriteLine($"{If(result.IsSuccessful, "ok", "failed")}: {result.ErrorMessage}")
         Next
 
         Using command = sysArgs.Db.GetSqlStringCommand(
@@ -121,6 +116,29 @@ Public Module ImportExamples
             Next
             Return If(written.Rows.Count > 0 AndAlso reported.All(Function(r) r.IsSuccessful), 0, 1)
         End Using
+    End Function
+
+    ''' <summary>
+    ''' order-import file customer: a Brarovan purchase order file into orders, despatches and order lines of a
+    ''' customer (OrderImportFactory.GetImporterInstance, ImportOrderFile), as the order screen imports it; the
+    ''' customer FRESHCO comes from master.sql. Prints the orders written.
+    ''' </summary>
+    Public Function OrderImport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        ExampleRecords.Master(sysArgs, IO.Path.GetDirectoryName(args(0)))
+        Dim customer As New Customer(sysArgs)
+        customer.OpenRecordByCustomerCode(args(1)).ThrowIfError()
+
+        Dim importer As IOrderImport = OrderImportFactory.GetImporterInstance(sysArgs, OrderImportFormat.OrderImportFormatIndex.Brarovan)
+        Dim orderIds As New List(Of Integer)
+        Dim result As IMethodResult = importer.ImportOrderFile(args(0), CInt(customer.ID), orderIds)
+        If Not result.IsSuccessful Then Console.WriteLine(result.ErrorMessage) : Return 1
+        For Each orderId In orderIds
+            Dim order As New Order(sysArgs)
+            order.OpenRecord(orderId).ThrowIfError()
+            Console.WriteLine($"order {order.PoNumber} version {order.VersionNo} for {order.RequiredDate:yyyy-MM-dd}, status {order.OrderStatusId}: " &
+                              String.Join(", ", order.OrderLines.Select(Function(line) $"line {line.LineNumber} {line.Product.ProductCode} x {line.Quantity} at {line.PricePerUnit}")))
+        Next
+        Return 0
     End Function
 
 End Module

@@ -11,7 +11,8 @@ Public Module Program
     Private ReadOnly Commands As New Dictionary(Of String, Func(Of ISystemArguments, String(), Integer))(StringComparer.OrdinalIgnoreCase) From {
         {"picker-import", AddressOf ImportExamples.PickerImport},
         {"custom-file-import", AddressOf ImportExamples.CustomFileImport},
-        {"receipt-import", AddressOf ImportExamples.ReceiptImport}
+        {"receipt-import", AddressOf ImportExamples.ReceiptImport},
+        {"order-import", AddressOf ImportExamples.OrderImport}
     }
 
     Public Function Main(ByVal args() As String) As Integer

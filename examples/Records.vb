@@ -6,6 +6,15 @@ Imports DorleZa.BusinessObjects
 ''' </summary>
 Public Module ExampleRecords
 
+    ''' <summary>The master records of the examples' files: master.sql in their folder, run once (on a catalog without supplier SUP1).</summary>
+    Public Sub Master(ByVal sysArgs As ISystemArguments, ByVal dataFolder As String)
+        If New Supplier(sysArgs).OpenRecordBySupplierCode("SUP1").IsSuccessful Then Return
+        Dim script As String = IO.File.ReadAllText(IO.Path.Combine(dataFolder, "master.sql"))
+        For Each statement In Text.RegularExpressions.Regex.Split(script, "^GO\s*$", Text.RegularExpressions.RegexOptions.Multiline)
+            If statement.Contains("INSERT") Then sysArgs.Db.ExecuteNonQuery(sysArgs.Db.GetSqlStringCommand(statement))
+        Next
+    End Sub
+
     ''' <summary>The facility with this code and a packer of its own (pallet and batch numbers come from the packer).</summary>
     Public Function FacilityWithPacker(ByVal sysArgs As ISystemArguments, ByVal code As String) As Facility
         Dim site As New Facility(sysArgs)

@@ -1,7 +1,8 @@
--- The records that the receipt-import example's files name: a supplier (SUP1) with its orchard (ORCH1) and, for
--- each product code the workbook and the XML file carry, the product with its produce, variety, grade, size,
--- handling unit and its pallet type, and the XML file's carrier. scripts/examples receipt-import runs it on a catalog that has no
--- supplier SUP1. One statement per GO.
+-- The records that the example commands' files name, made by ExampleRecords.Master on a catalog that has no
+-- supplier SUP1: a supplier (SUP1) with its orchard (ORCH1); for each product code the receipt workbook and XML
+-- file carry, the product with its produce, variety, grade, size, handling unit and pallet type; the XML file's
+-- carrier; the order file's customer (FRESHCO, its delivery address and its group's product number 123).
+-- One statement per GO.
 INSERT INTO [dbo].[Entity] ([EntityCode], [EntityName], [EntityTypeId]) VALUES ('SUP1', 'Orchard Supplies Ltd', 1)
 GO
 INSERT INTO [dbo].[Supplier] ([EntityId], [SupplierCode], [SupplierDescription], [IsReceiptByVariety])
@@ -34,4 +35,19 @@ SELECT p.[ProductId], t.[PalletTypeID], 48, 1000 FROM [dbo].[Product] p, [dbo].[
 WHERE p.[ProductCode] = 'APL-80' AND t.[PalletTypeCode] = 'B'
 GO
 INSERT INTO [dbo].[TransportCompany] ([TransportCompanyCode], [TransportCompanyDescription]) VALUES ('FRT1', 'Valley Freight')
+GO
+INSERT INTO [dbo].[CustomerGroup] ([CustomerGroupCode], [CustomerGroupDescription]) VALUES ('BRAR', 'Brarovan Markets')
+GO
+INSERT INTO [dbo].[Entity] ([EntityCode], [EntityName], [EntityTypeId]) VALUES ('FRESHCO', 'FreshCo Distribution', 2)
+GO
+INSERT INTO [dbo].[Customer] ([EntityID], [CustomerGroupID], [CustomerCode], [CustomerDescription])
+SELECT e.[EntityId], g.[CustomerGroupID], 'FRESHCO', 'FreshCo Distribution' FROM [dbo].[Entity] e, [dbo].[CustomerGroup] g
+WHERE e.[EntityCode] = 'FRESHCO' AND g.[CustomerGroupCode] = 'BRAR'
+GO
+INSERT INTO [dbo].[EntityAddress] ([EntityId], [EntityAddressTypeId], [StreetNumber], [StreetRoad], [Suburb], [CityTown], [Country])
+SELECT [EntityId], 1, '12', 'Jellicoe Street', 'Te Puke', 'Tauranga', 'New Zealand' FROM [dbo].[Entity] WHERE [EntityCode] = 'FRESHCO'
+GO
+INSERT INTO [dbo].[CustomerGroupProductDefinition] ([ProductId], [CustomerGroupId], [CustomerProductNumber], [CustomerProductDescription])
+SELECT p.[ProductId], g.[CustomerGroupID], '123', 'Royal Gala 80s' FROM [dbo].[Product] p, [dbo].[CustomerGroup] g
+WHERE p.[ProductCode] = 'APL-80' AND g.[CustomerGroupCode] = 'BRAR'
 GO

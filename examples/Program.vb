@@ -16,7 +16,11 @@ Public Module Program
         {"payment", AddressOf Payments.Payment},
         {"profit-and-loss", AddressOf ProfitAndLoss.Calculate},
         {"despatch-documents", AddressOf Documents.DespatchDocuments},
-        {"packout-report", AddressOf Documents.PackoutReport}
+        {"packout-report", AddressOf Documents.PackoutReport},
+        {"picker-import", AddressOf ImportExamples.PickerImport},
+        {"custom-file-import", AddressOf ImportExamples.CustomFileImport},
+        {"receipt-import", AddressOf ImportExamples.ReceiptImport},
+        {"order-import", AddressOf ImportExamples.OrderImport}
     }
 
     Public Function Main(ByVal args() As String) As Integer

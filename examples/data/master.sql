@@ -1,0 +1,53 @@
+-- The records that the example commands' files name, made by ExampleRecords.Master on a catalog that has no
+-- supplier SUP1: a supplier (SUP1) with its orchard (ORCH1); for each product code the receipt workbook and XML
+-- file carry, the product with its produce, variety, grade, size, handling unit and pallet type; the XML file's
+-- carrier; the order file's customer (FRESHCO, its delivery address and its group's product number 123).
+-- One statement per GO.
+INSERT INTO [dbo].[Entity] ([EntityCode], [EntityName], [EntityTypeId]) VALUES ('SUP1', 'Orchard Supplies Ltd', 1)
+GO
+INSERT INTO [dbo].[Supplier] ([EntityId], [SupplierCode], [SupplierDescription], [IsReceiptByVariety])
+SELECT [EntityId], 'SUP1', 'Orchard Supplies Ltd', 1 FROM [dbo].[Entity] WHERE [EntityCode] = 'SUP1'
+GO
+INSERT INTO [dbo].[SupplierModule] ([SupplierId], [SupplierModuleCode], [SupplierModuleDescription], [SupplierModuleAlias])
+SELECT [SupplierId], 'ORCH1', 'Home orchard', 'ORCH1' FROM [dbo].[Supplier] WHERE [SupplierCode] = 'SUP1'
+GO
+INSERT INTO [dbo].[Produce] ([ProduceCode], [ProduceDescription]) VALUES ('APL', 'Apples')
+GO
+INSERT INTO [dbo].[Variety] ([ProduceId], [VarietyCode], [VarietyDescription])
+SELECT [ProduceId], 'ROY', 'Royal Gala' FROM [dbo].[Produce] WHERE [ProduceCode] = 'APL'
+GO
+INSERT INTO [dbo].[Grade] ([GradeCode], [GradeDescription]) VALUES ('EXP', 'Export')
+GO
+INSERT INTO [dbo].[ProductSize] ([ProduceId], [ProductSizeCode], [ProductSizeDescription])
+SELECT [ProduceId], '80', 'Count 80' FROM [dbo].[Produce] WHERE [ProduceCode] = 'APL'
+GO
+INSERT INTO [dbo].[HandlingUnit] ([HandlingUnitCode], [HandlingUnitDescription], [TareWeight]) VALUES ('TRAY', 'Tray carton', 0.5)
+GO
+INSERT INTO [dbo].[PalletType] ([PalletTypeCode], [PalletTypeDescription], [TareWeight]) VALUES ('B', 'Bin pallet', 40)
+GO
+INSERT INTO [dbo].[Product] ([ProduceId], [VarietyId], [GradeId], [ProductSizeId], [HandlingUnitId], [ProductCode], [ProductDescription], [Weight], [InwardsProduct])
+SELECT v.[ProduceId], v.[VarietyId], g.[GradeId], s.[ProductSizeId], h.[HandlingUnitId], 'APL-80', 'Royal Gala export count 80', 18.5, 1
+FROM [dbo].[Variety] v, [dbo].[Grade] g, [dbo].[ProductSize] s, [dbo].[HandlingUnit] h
+WHERE v.[VarietyCode] = 'ROY' AND g.[GradeCode] = 'EXP' AND s.[ProductSizeCode] = '80' AND h.[HandlingUnitCode] = 'TRAY'
+GO
+INSERT INTO [dbo].[ProductToPalletType] ([ProductId], [PalletTypeId], [UnitsPerPallet], [GrossWeight])
+SELECT p.[ProductId], t.[PalletTypeID], 48, 1000 FROM [dbo].[Product] p, [dbo].[PalletType] t
+WHERE p.[ProductCode] = 'APL-80' AND t.[PalletTypeCode] = 'B'
+GO
+INSERT INTO [dbo].[TransportCompany] ([TransportCompanyCode], [TransportCompanyDescription]) VALUES ('FRT1', 'Valley Freight')
+GO
+INSERT INTO [dbo].[CustomerGroup] ([CustomerGroupCode], [CustomerGroupDescription]) VALUES ('BRAR', 'Brarovan Markets')
+GO
+INSERT INTO [dbo].[Entity] ([EntityCode], [EntityName], [EntityTypeId]) VALUES ('FRESHCO', 'FreshCo Distribution', 2)
+GO
+INSERT INTO [dbo].[Customer] ([EntityID], [CustomerGroupID], [CustomerCode], [CustomerDescription])
+SELECT e.[EntityId], g.[CustomerGroupID], 'FRESHCO', 'FreshCo Distribution' FROM [dbo].[Entity] e, [dbo].[CustomerGroup] g
+WHERE e.[EntityCode] = 'FRESHCO' AND g.[CustomerGroupCode] = 'BRAR'
+GO
+INSERT INTO [dbo].[EntityAddress] ([EntityId], [EntityAddressTypeId], [StreetNumber], [StreetRoad], [Suburb], [CityTown], [Country])
+SELECT [EntityId], 1, '12', 'Jellicoe Street', 'Te Puke', 'Tauranga', 'New Zealand' FROM [dbo].[Entity] WHERE [EntityCode] = 'FRESHCO'
+GO
+INSERT INTO [dbo].[CustomerGroupProductDefinition] ([ProductId], [CustomerGroupId], [CustomerProductNumber], [CustomerProductDescription])
+SELECT p.[ProductId], g.[CustomerGroupID], '123', 'Royal Gala 80s' FROM [dbo].[Product] p, [dbo].[CustomerGroup] g
+WHERE p.[ProductCode] = 'APL-80' AND g.[CustomerGroupCode] = 'BRAR'
+GO

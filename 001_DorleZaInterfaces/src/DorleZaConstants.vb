@@ -133,7 +133,8 @@ Public Class DorleZaConstants
 #Region "PalletStatusIndex"
     ''' <summary>
     ''' Pallet status ids (Pallet.PalletStatusId), valued as PalletStatus.PalletStatusIndex; the statuses it has no
-    ''' member for are numbered after it.
+    ''' member for are numbered after it. Provisional, the status ReinstatePackHelper gives a reinstated pallet, is
+    ''' InStore, the status moving the packs back onto it requires.
     ''' </summary>
     Public Enum PalletStatusIndex
         Allocated = 8
@@ -141,7 +142,7 @@ Public Class DorleZaConstants
         Onhold = 16
         Packed = 7
         PartDispatch = 17
-        Provisional = 18
+        Provisional = InStore
         ReadyToTip = 19
         Unlabelled = 20
         XFacilityDespatchError = 21
@@ -203,7 +204,8 @@ Public Class DorleZaConstants
     ''' values and a "TTnn_" member is nn; for the other members no code states the stored id, so they are numbered
     ''' from 100 and members spelt alike (Dispatch/Despatch, with or without "_") share one value. CreatePallet and
     ''' CreatePacks, which Pallet.CreateNewPallet and Pack's receipting use, are the NewPallet and NewPack that
-    ''' TransactionManager.Process handles.
+    ''' TransactionManager.Process handles. ReinstatePalletsOnScreen and ReinstatePacksOnScreen, whose trans pallets and
+    ''' packs ReinstatePackHelper hands over for bulk insert, are the BulkInsertTransactionRecords that does it.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -468,9 +470,9 @@ Public Class DorleZaConstants
         ReceiveInwardsRecieptTransaction = 337
         ReceivePalletsToFacility = 338
         ReinstatePack = 339
-        ReinstatePacksOnScreen = 340
+        ReinstatePacksOnScreen = BulkInsertTransactionRecords
         ReinstatePalletLine = 341
-        ReinstatePalletsOnScreen = 342
+        ReinstatePalletsOnScreen = BulkInsertTransactionRecords
         RemoveCreditPacks = 343
         RemoveDebitPacks = 344
         RemoveFromReworkRun = 345

@@ -5066,3 +5066,8 @@ GO
 INSERT INTO [dbo].[UnitOfMeasure] ([UnitOfMeasureId], [UnitOfMeasureCode], [UnitOfMeasureDescription]) VALUES
   (1, 'Kgs', 'Kgs'), (2, 'Unit', 'Unit'), (3, 'Bin', 'Bin'), (4, 'Tonnes', 'Tonnes');
 GO
+-- i25/sales invoicing: SalesInvoice.GetDespatchLines (SalesInvoiceCreator.UpdateExistingDespatchesForInvoicing) reads a despatch's lines.
+CREATE VIEW [dbo].[vw_DespatchLinesForUpdate] AS
+SELECT OrderLine.DespatchId AS DespatchID, OrderLine.ProductID AS ProductId, Product.FruitPerPack, Product.Weight, OrderLine.Quantity, OrderLine.OrderLineID
+FROM [dbo].[OrderLine] INNER JOIN [dbo].[Product] ON OrderLine.ProductID = Product.ProductId;
+GO

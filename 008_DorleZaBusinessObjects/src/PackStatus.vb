@@ -86,7 +86,7 @@ Public Class PackStatus
     CreditDeleted = Despatched
     DespatchedInProgress = 20 'value not given by any caller
     PackedAndSold = 21 'value not given by any caller
-    Provisional = 22 'value not given by any caller
+    Provisional = Instore ' a reinstated pack (ReinstatePackHelper), back on its pallet
   End Enum
 
   'Name of the field displayed in grids and used in sort clauses

@@ -1,0 +1,228 @@
+Imports System.Data
+Imports DorleZa.ApplicationLogic.Invoices
+
+''' <summary>
+''' 007's (DorleZa.ApplicationLogic) jobs whose only callers are the DorleZa screens: each command makes the rows
+''' its job needs, does the screen's call and no more, and prints the rows the job wrote.
+''' </summary>
+Public Module ApplicationLogicExamples
+
+#Region "Sales invoicing"
+
+    ''' <summary>
+    ''' sales-invoice: a priced order with one line, despatched; the despatch is invoiced (InvoiceDespatch, with the
+    ''' lines as the despatch screen hands them over, and the despatch's handling units and pallets) and the invoice
+    ''' approved (ApproveSalesInvoice).
+    ''' </summary>
+    Public Function SalesInvoice(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim despatchId As Integer = MakeSalesDespatch(sysArgs, True)
+
+        Dim creator As New SalesInvoiceCreator(sysArgs, Nothing)
+        Dim sinv As New DorleZa.BusinessObjects.SalesInvoice(sysArgs)
+        Dim errMsg As String = ""
+        If Not creator.InvoiceDespatch(errMsg, despatchId, DespatchScreenLines(sysArgs, despatchId), sinv.GetDespatchHandlingUnits(despatchId),
+                                       sinv.GetDespatchPallets(despatchId), FromDespatchForm:=True) Then
+            Console.Error.WriteLine("InvoiceDespatch: " & errMsg)
+            Return 1
+        End If
+        Dim invoice As New DorleZa.BusinessObjects.SalesInvoice(sysArgs)
+        invoice.OpenRecordByDespatchIdDeletedDate(despatchId, Torvovia.Interfaces.Constants.EmptyDateValue).ThrowIfError()
+        Dim approved As IMethodResult = creator.ApproveSalesInvoice(CInt(invoice.ID))
+        If Not approved.IsSuccessful Then
+            Console.Error.WriteLine("ApproveSalesInvoice: " & approved.ErrorMessage)
+            Return 1
+        End If
+        PrintInvoice(sysArgs, despatchId)
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' sales-reinvoice: a despatch made as for sales-invoice, then every open despatch invoiced again from its own lines
+    ''' (UpdateExistingDespatchesForInvoicing, which reads them through SalesInvoice.GetDespatchLines).
+    ''' </summary>
+    Public Function SalesReinvoice(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim despatchId As Integer = MakeSalesDespatch(sysArgs, True)
+        Dim errMsg As String = ""
+        Dim ok As Boolean = New SalesInvoiceCreator(sysArgs, Nothing).UpdateExistingDespatchesForInvoicing(errMsg)
+        PrintInvoice(sysArgs, despatchId)
+        If Not ok Then
+            Console.Error.WriteLine("UpdateExistingDespatchesForInvoicing: " & errMsg)
+            Return 1
+        End If
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' The rows a sales invoice is made from: sales invoices approved on finalisation, a product, an order (priced or
+    ''' not) with one line of 12 packs at 8.50, and its despatch by a carrier; returns the despatch's id.
+    ''' </summary>
+    Public Function MakeSalesDespatch(ByVal sysArgs As ISystemArguments, ByVal priced As Boolean) As Integer
+        Dim stamp As String = NextStamp()
+        Dim config As New InvoiceConfiguration(sysArgs)
+        Dim configArgs As New InvoiceConfiguration.FilterArguments()
+        configArgs.InvoiceTypeId("=") = InvoiceType.InvoiceTypeIndex.SalesInvoice
+        If config.OpenRecordByFilterArguments(configArgs).Result <> IMethodResult.MethodResultStatus.Success Then config.AddNew()
+        config.InvoiceTypeId = InvoiceType.InvoiceTypeIndex.SalesInvoice
+        config.AllowApprovalFromFinalisation = True
+        Save(config)
+
+        Dim product As Product = MakeProduct(sysArgs, "SI" & stamp)
+        Dim order As New Order(sysArgs) With {.OrderNumber = "SO" & stamp, .OrderDate = DateTime.Today, .RequiredDate = DateTime.Today, .Priced = priced}
+        Save(order)
+        Dim line As New OrderLine(sysArgs) With {.OrderId = CInt(order.ID), .ProductId = CInt(product.ID), .Quantity = 12D, .PricePerUnit = 8.5D, .LineNumber = "1",
+            .OrderUnitTypeId = OrderUnitType.OrderUnitTypeIndex.Pack}
+        Save(line)
+        Dim carrier As New TransportCompany(sysArgs) With {.TransportCompanyCode = "T" & stamp, .TransportCompanyDescription = "Carrier " & stamp}
+        Save(carrier)
+        Dim despatch As New Despatch(sysArgs) With {.DespatchRef = "D" & stamp, .DespatchDate = DateTime.Today, .OrderId = CInt(order.ID),
+            .LocalTransportCompanyId = CInt(carrier.ID)}
+        Save(despatch)
+        line.DespatchId = CInt(despatch.ID)
+        Save(line)
+        Return CInt(despatch.ID)
+    End Function
+
+    ''' <summary>
+    ''' A despatch's lines as the despatch screen hands them to InvoiceDespatch (FromDespatchForm): each order line's
+    ''' product, quantity this despatch and price, from one batch (a harvest of a planting in a payment run).
+    ''' </summary>
+    Public Function DespatchScreenLines(ByVal sysArgs As ISystemArguments, ByVal despatchId As Integer) As DataTable
+        Dim stamp As String = NextStamp()
+        Dim run As New PaymentRun(sysArgs) With {.PaymentRunNumber = "PR" & stamp}
+        Save(run)
+        Dim planting As New Planting(sysArgs) With {.PlantingCode = "PL" & stamp, .PlantedDate = DateTime.Today.AddYears(-1)}
+        Save(planting)
+        Dim batch As New Batch(sysArgs) With {.BatchCode = "B" & stamp, .PlantingId = CInt(planting.ID), .HarvestDate = DateTime.Today, .PaymentRunId = CInt(run.ID)}
+        Save(batch)
+        Dim lines As New DataTable()
+        For Each c In {"ProductId", "OrderLineId", "BatchId"} : lines.Columns.Add(c, GetType(Integer)) : Next
+        For Each c In {"QuantityThisDespatch", "PricePerUnit"} : lines.Columns.Add(c, GetType(Decimal)) : Next
+        For Each ol As OrderLine In New OrderLine(sysArgs).ListAsOrderLinesByDespatchId(despatchId, Torvovia.Interfaces.Constants.EmptyDateValue)
+            lines.Rows.Add(ol.ProductId, CInt(ol.ID), CInt(batch.ID), ol.Quantity, ol.PricePerUnit)
+        Next
+        Return lines
+    End Function
+
+    Private Sub PrintInvoice(ByVal sysArgs As ISystemArguments, ByVal despatchId As Integer)
+        PrintRows(sysArgs, "SalesInvoice", "SELECT SalesInvioceID, DespatchID, AppUserID, Exported FROM SalesInvoice WHERE DespatchID = @id AND DeletedDate > GETDATE()", despatchId)
+        PrintRows(sysArgs, "SalesInvoiceLine", "SELECT l.SalesInvoiceLineID, l.SalesInvoiceID, l.ProductID, l.OrderLineId, l.Quantity, l.UnitPrice FROM SalesInvoiceLine l INNER JOIN SalesInvoice s ON s.SalesInvioceID = l.SalesInvoiceID WHERE s.DespatchID = @id AND s.DeletedDate > GETDATE()", despatchId)
+        PrintRows(sysArgs, "InvoiceApproval", "SELECT a.InvoiceApprovalId, a.InvoiceTypeId, a.InvoiceId, a.AppUserId FROM InvoiceApproval a INNER JOIN SalesInvoice s ON s.SalesInvioceID = a.InvoiceId WHERE a.InvoiceTypeId = 1 AND s.DespatchID = @id AND a.DeletedDate > GETDATE()", despatchId)
+    End Sub
+
+#End Region
+
+#Region "Reinstating packs"
+
+    ''' <summary>
+    ''' reinstate-pallet: a written-off pallet of three written-off packs is reinstated with its packs
+    ''' (ReinstatePackHelper.ReinstatePallet, once ReinstatePackValidator has passed the pallet, as the reinstate screen does).
+    ''' </summary>
+    Public Function ReinstatePallet(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim packIds As New List(Of Integer)
+        Dim palletId As Integer = MakeWrittenOffPallet(sysArgs, packIds)
+        Dim result As IMethodResult = DorleZa.ApplicationLogic.ReinstatePacks.ReinstatePackValidator.ValidateDestinationPallet(sysArgs, Nothing, palletId, packIds, Nothing)
+        If result.IsSuccessful Then result = New DorleZa.ApplicationLogic.ReinstatePacks.ReinstatePackHelper(sysArgs, Nothing).ReinstatePallet(palletId, packIds)
+        If Not result.IsSuccessful Then
+            Console.Error.WriteLine("ReinstatePallet: " & result.ErrorMessage)
+            Return 1
+        End If
+        PrintRows(sysArgs, "Pallet", "SELECT PalletId, PalletNumber, PalletStatusId, FacilityId, DeletedDate FROM Pallet WHERE PalletId = @id", palletId)
+        PrintRows(sysArgs, "Pack", "SELECT PackID, PackNumber, PackStatusID, PalletID, ReasonForLossID, WriteOffValue FROM Pack WHERE PalletID = @id", palletId)
+        PrintRows(sysArgs, "WriteOffPack", "SELECT WriteOffPackId, PackID, DeletedDate FROM WriteOffPack WHERE PalletId = @id", palletId)
+        PrintRows(sysArgs, "TransHeader", "SELECT h.TransHeaderId, h.TransTypeId, COUNT(DISTINCT tp.TransPalletId) AS TransPallets, COUNT(DISTINCT k.TransPackId) AS TransPacks FROM TransHeader h LEFT JOIN TransPallet tp ON tp.TransHeaderId = h.TransHeaderId AND tp.PalletId = @id LEFT JOIN TransPack k ON k.TransHeaderId = h.TransHeaderId WHERE tp.TransPalletId IS NOT NULL OR k.PackId IN (SELECT PackID FROM Pack WHERE PalletID = @id) GROUP BY h.TransHeaderId, h.TransTypeId", palletId)
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' A facility with its packer, a product, a pallet of it made as the packing line makes one, written off, and three
+    ''' written-off packs of it, taken off the pallet (a write-off pack row each keeps it); returns the pallet's id and fills packIds.
+    ''' </summary>
+    Public Function MakeWrittenOffPallet(ByVal sysArgs As ISystemArguments, ByVal packIds As List(Of Integer)) As Integer
+        Dim facilityId As Integer = MakeFacility(sysArgs)
+        Dim product As Product = MakeProduct(sysArgs, "RP" & NextStamp())
+        Dim palletType As New PalletType(sysArgs) With {.PalletTypeCode = "PT" & NextStamp(), .PalletTypeDescription = "Pallet type"}
+        Save(palletType)
+        Save(New ProductToPalletType(sysArgs) With {.ProductId = CInt(product.ID), .PalletTypeId = CInt(palletType.ID), .UnitsPerPallet = 40})
+        Dim palletId As Integer
+        Dim errMsg As String = ""
+        If Not New Pallet(sysArgs).CreateNewPallet(CInt(palletType.ID), errMsg, palletId, facilityId:=facilityId) Then Throw New ApplicationException(errMsg)
+        Dim pallet As New Pallet(sysArgs)
+        pallet.OpenRecord(palletId).ThrowIfError()
+        For i As Integer = 1 To 3
+            Dim pack As New Pack(sysArgs) With {.LookupField = NextStamp() & i.ToString(), .PalletId = -1, .FacilityId = facilityId,
+                .ProductId = CInt(product.ID), .PackedOnDate = DateTime.Today, .BestBeforeDate = DateTime.Today.AddDays(30),
+                .PackStatusId = PackStatus.PackStatusIndex.WriteOff, .WriteOffValue = 4.5D}
+            Save(pack)
+            packIds.Add(CInt(pack.ID))
+            Save(New WriteOffPack(sysArgs) With {.PackId = CInt(pack.ID), .PalletId = palletId, .AppUserId = CInt(sysArgs.AppUserId), .ComputerName = Environment.MachineName})
+        Next
+        pallet.ProductId = CInt(product.ID)
+        pallet.PalletStatusId = PalletStatus.PalletStatusIndex.WriteOff
+        Save(pallet)
+        Return palletId
+    End Function
+
+#End Region
+
+#Region "Helpers"
+
+    ''' <summary>The first two-digit packing code no packer has.</summary>
+    Private Function FreePackingCode(ByVal sysArgs As ISystemArguments) As String
+        Dim used = New Packer(sysArgs).ListAsPackersByDeletedDate(New DateTime(1900, 1, 1)).Select(Function(p) p.PackerPackingCode).ToList()
+        Return Enumerable.Range(10, 90).Select(Function(n) n.ToString()).First(Function(c) Not used.Contains(c))
+    End Function
+
+    ''' <summary>A facility with a packer of its own, which numbers its pallets and packs.</summary>
+    Private Function MakeFacility(ByVal sysArgs As ISystemArguments) As Integer
+        Dim stamp As String = NextStamp()
+        Dim packer As New Packer(sysArgs) With {.PackerCode = "P" & stamp, .PackerDescription = "Packer " & stamp, .PackerPackingCode = FreePackingCode(sysArgs),
+            .NextUniquePackNumber = 1, .NextUniquePalletNumber = 1, .BatchCreationRuleId = BatchCreationRule.BatchCreationRuleIndex.BatchPerPlanting}
+        Save(packer)
+        Dim site As New Facility(sysArgs) With {.FacilityCode = "F" & stamp, .FacilityDescription = "Facility " & stamp, .PackerId = CInt(packer.ID)}
+        Save(site)
+        Return CInt(site.ID)
+    End Function
+
+    Private _stamp As Integer
+
+    ''' <summary>A short code part of its own for each set of rows made (the second of the day and a count).</summary>
+    Private Function NextStamp() As String
+        _stamp += 1
+        Return CInt(DateTime.Now.TimeOfDay.TotalSeconds).ToString("00000") & _stamp.ToString()
+    End Function
+
+    ''' <summary>A product in a group of its own, ordered by the pack.</summary>
+    Private Function MakeProduct(ByVal sysArgs As ISystemArguments, ByVal code As String) As Product
+        Dim group As New ProductGroup(sysArgs) With {.ProductGroupCode = code, .DescriptionField = code, .PaymentMethodId = PaymentMethod.PaymentMethodIndex.UnitPacking,
+            .GlCode = "4000", .GlDescription = "Sales", .CreditGlCode = "4010", .CreditGlDescription = "Credits"}
+        Save(group)
+        Dim product As New Product(sysArgs) With {.ProductCode = code, .ProductDescription = code, .FruitPerPack = 20, .Weight = 10D,
+            .ProductGroupId = CInt(group.ID), .OrderUnitTypeId = OrderUnitType.OrderUnitTypeIndex.Pack}
+        Save(product)
+        Return product
+    End Function
+
+    ''' <summary>Saves a business object, or throws with what its save or validation said.</summary>
+    Private Sub Save(ByVal bo As Object)
+        Dim result As IMethodResult = CType(bo.SaveRecord(), IMethodResult)
+        If result.Result <> IMethodResult.MethodResultStatus.Success Then
+            Throw New ApplicationException(bo.GetType().Name & ": " & result.ErrorMessage & " " & result.ToValidationString())
+        End If
+    End Sub
+
+    ''' <summary>Prints the rows a query finds, one line each, under a title; @id takes the given value.</summary>
+    Private Sub PrintRows(ByVal sysArgs As ISystemArguments, ByVal title As String, ByVal sql As String, ByVal id As Integer)
+        Dim db = CType(sysArgs, SystemArguments).Db
+        Using cmd As Common.DbCommand = db.GetSqlStringCommand(sql)
+            db.AddInParameter(cmd, "@id", DbType.Int32, id)
+            Dim dt As DataTable = db.ExecuteDataSet(cmd).Tables(0)
+            Console.WriteLine($"{title}: {dt.Rows.Count} row(s)")
+            For Each dr As DataRow In dt.Rows
+                Console.WriteLine("  " & String.Join(", ", dt.Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName & "=" & Convert.ToString(dr(c)))))
+            Next
+        End Using
+    End Sub
+
+#End Region
+
+End Module

@@ -164,6 +164,58 @@ Public Module ApplicationLogicExamples
 
 #End Region
 
+#Region "Payment pools"
+
+    ''' <summary>
+    ''' payment-pool: a pool paid by supplier, with a throughput cost, is processed for two products of one grower
+    ''' (PaymentPoolHelper.ProcessPayment with the pool's data rows and its cost fields, as the pool screen passes them).
+    ''' </summary>
+    Public Function PaymentPool(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim costFields As New List(Of PaymentPoolHelper.CustomCost)
+        Dim data As DataTable = Nothing
+        Dim poolId As Integer = MakePaymentPool(sysArgs, data, costFields)
+        Dim result As IMethodResult = New PaymentPoolHelper(sysArgs, poolId).ProcessPayment(data, costFields)
+        If Not result.IsSuccessful Then
+            Console.Error.WriteLine("ProcessPayment: " & result.ErrorMessage)
+            Return 1
+        End If
+        PrintRows(sysArgs, "PaymentPool", "SELECT PaymentPoolId, PaymentPoolCode, Processed FROM PaymentPool WHERE PaymentPoolId = @id", poolId)
+        PrintRows(sysArgs, "PaymentInvoice", "SELECT PaymentInvoiceId, SupplierId, InvoiceNumber FROM PaymentInvoice WHERE PaymentPoolId = @id", poolId)
+        PrintRows(sysArgs, "PaymentInvoiceLine", "SELECT l.PaymentInvoiceLineId, l.ProductId, l.Quantity, l.Rate, l.Total FROM PaymentInvoiceLine l INNER JOIN PaymentInvoice i ON i.PaymentInvoiceId = l.PaymentInvoiceId WHERE i.PaymentPoolId = @id", poolId)
+        PrintRows(sysArgs, "PaymentInvoiceCostLine", "SELECT l.PaymentInvoiceCostLineId, l.ProductId, l.CostTypeId, l.PaymentPoolCostId, l.Quantity, l.Rate, l.Total FROM PaymentInvoiceCostLine l INNER JOIN PaymentInvoice i ON i.PaymentInvoiceId = l.PaymentInvoiceId WHERE i.PaymentPoolId = @id", poolId)
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' A payment run and its pool, paid by supplier, with a throughput cost at 0.25 a pack; a grower; the pool's data
+    ''' rows, one per product packed for it (packs, gross sales and the cost taken off them), and its cost fields.
+    ''' </summary>
+    Public Function MakePaymentPool(ByVal sysArgs As ISystemArguments, ByRef data As DataTable, ByVal costFields As List(Of PaymentPoolHelper.CustomCost)) As Integer
+        Dim stamp As String = NextStamp()
+        Dim run As New PaymentRun(sysArgs) With {.PaymentRunNumber = "PR" & stamp}
+        Save(run)
+        Dim pool As New DorleZa.BusinessObjects.PaymentPool(sysArgs) With {.PaymentPoolCode = "PP" & stamp, .PaymentPoolDescription = "Pool " & stamp,
+            .PaymentRunId = CInt(run.ID), .PaymentLevelId = 1}
+        Save(pool)
+        Dim cost As New CostType(sysArgs)
+        cost.OpenRecord(CostType.CostTypeIndex.Throughput).ThrowIfError()
+        Save(New PaymentPoolCost(sysArgs) With {.PaymentPoolId = CInt(pool.ID), .CostTypeId = CInt(cost.ID), .Rate = 0.25D})
+        costFields.Add(New PaymentPoolHelper.CustomCost(cost, False))
+        Dim grower As New Supplier(sysArgs) With {.SupplierCode = "G" & stamp, .DescriptionField = "Grower " & stamp, .GrowerPaymentApplicable = True}
+        Save(grower)
+
+        data = New DataTable()
+        For Each c In {"SupplierId", "ProductId", "VarietyId", "GradeId", "HandlingUnitId", "FruitPerPack"} : data.Columns.Add(c, GetType(Integer)) : Next
+        For Each c In {"Quantity", "UnitQuantity", "GrossSalesAdj", costFields(0).AdjustedColumnName} : data.Columns.Add(c, GetType(Decimal)) : Next
+        For Each packs As Decimal In {100D, 40D}
+            Dim product As Product = MakeProduct(sysArgs, "PP" & NextStamp())
+            data.Rows.Add(CInt(grower.ID), CInt(product.ID), -1, -1, -1, product.FruitPerPack, packs, packs, packs * 12D, packs * 0.25D)
+        Next
+        Return CInt(pool.ID)
+    End Function
+
+#End Region
+
 #Region "Helpers"
 
     ''' <summary>The first two-digit packing code no packer has.</summary>

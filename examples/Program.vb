@@ -11,7 +11,8 @@ Public Module Program
     Private ReadOnly Commands As New Dictionary(Of String, Func(Of ISystemArguments, String(), Integer))(StringComparer.OrdinalIgnoreCase) From {
         {"sales-invoice", AddressOf ApplicationLogicExamples.SalesInvoice},
         {"sales-reinvoice", AddressOf ApplicationLogicExamples.SalesReinvoice},
-        {"reinstate-pallet", AddressOf ApplicationLogicExamples.ReinstatePallet}
+        {"reinstate-pallet", AddressOf ApplicationLogicExamples.ReinstatePallet},
+        {"payment-pool", AddressOf ApplicationLogicExamples.PaymentPool}
     }
 
     Public Function Main(ByVal args() As String) As Integer

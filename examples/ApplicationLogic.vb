@@ -216,6 +216,65 @@ Public Module ApplicationLogicExamples
 
 #End Region
 
+#Region "Stock returns"
+
+    ''' <summary>
+    ''' stock-return: an instore pallet of two instore packs is returned whole onto a grower's receipt at its facility
+    ''' (StockReturnHelper.ReturnInwardsPallets with the pallet's packs, as the stock return screen passes them).
+    ''' </summary>
+    Public Function StockReturn(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim packIds As New List(Of Integer)
+        Dim facilityId, receiptId As Integer
+        Dim palletId As Integer = MakeInstorePallet(sysArgs, packIds, facilityId, receiptId)
+        Dim errMsg As String = ""
+        Dim ok As Boolean = New DorleZa.ApplicationLogic.StockReturns.StockReturnHelper(sysArgs).ReturnInwardsPallets(
+            New Dictionary(Of Integer, IEnumerable(Of Integer)) From {{palletId, packIds}}, receiptId, facilityId,
+            DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.ReturnInwardsPalletTransaction, errMsg)
+        PrintRows(sysArgs, "Pallet", "SELECT PalletId, PalletNumber, PalletStatusId, FacilityId, InwardsReceiptId FROM Pallet WHERE PalletId = @id", palletId)
+        PrintRows(sysArgs, "Pack", "SELECT PackID, PackNumber, PackStatusID, PalletID, FacilityId FROM Pack WHERE PalletID = @id", palletId)
+        If Not ok Then
+            Console.Error.WriteLine("ReturnInwardsPallets: " & errMsg)
+            Return 1
+        End If
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' A facility, a grower's receipt at it by a carrier, and a pallet of a product instore there with two instore packs;
+    ''' returns the pallet's id and fills packIds, facilityId and receiptId.
+    ''' </summary>
+    Public Function MakeInstorePallet(ByVal sysArgs As ISystemArguments, ByVal packIds As List(Of Integer), ByRef facilityId As Integer, ByRef receiptId As Integer) As Integer
+        Dim stamp As String = NextStamp()
+        facilityId = MakeFacility(sysArgs)
+        Dim grower As New Supplier(sysArgs) With {.SupplierCode = "G" & stamp, .DescriptionField = "Grower " & stamp}
+        Save(grower)
+        Dim carrier As New TransportCompany(sysArgs) With {.TransportCompanyCode = "T" & stamp, .TransportCompanyDescription = "Carrier " & stamp}
+        Save(carrier)
+        Dim receipt As New InwardsReceipt(sysArgs) With {.InwardsReceiptNumber = "R" & stamp, .SupplierId = CInt(grower.ID), .SourceFacilityId = -1,
+            .DestinationFacilityId = facilityId, .InwardsReceiptTypeId = InwardsReceiptType.InwardsReceiptTypeIndex.FromSupplier, .ReceiptedDate = DateTime.Today,
+            .TransportCompanyId = CInt(carrier.ID)}
+        Save(receipt)
+        receiptId = CInt(receipt.ID)
+        Dim product As Product = MakeProduct(sysArgs, "SR" & stamp)
+        Dim palletId As Integer
+        Dim errMsg As String = ""
+        If Not New Pallet(sysArgs).CreateNewPallet(-1, errMsg, palletId, facilityId:=facilityId) Then Throw New ApplicationException(errMsg)
+        Dim pallet As New Pallet(sysArgs)
+        pallet.OpenRecord(palletId).ThrowIfError()
+        For i As Integer = 1 To 2
+            Dim pack As New Pack(sysArgs) With {.LookupField = NextStamp() & i.ToString(), .PalletId = palletId, .FacilityId = facilityId,
+                .ProductId = CInt(product.ID), .PackedOnDate = DateTime.Today, .BestBeforeDate = DateTime.Today.AddDays(30), .PackStatusId = PackStatus.PackStatusIndex.Instore}
+            Save(pack)
+            packIds.Add(CInt(pack.ID))
+        Next
+        pallet.ProductId = CInt(product.ID)
+        pallet.PalletStatusId = PalletStatus.PalletStatusIndex.Instore
+        Save(pallet)
+        Return palletId
+    End Function
+
+#End Region
+
 #Region "Helpers"
 
     ''' <summary>The first two-digit packing code no packer has.</summary>

@@ -12,7 +12,8 @@ Public Module Program
         {"sales-invoice", AddressOf ApplicationLogicExamples.SalesInvoice},
         {"sales-reinvoice", AddressOf ApplicationLogicExamples.SalesReinvoice},
         {"reinstate-pallet", AddressOf ApplicationLogicExamples.ReinstatePallet},
-        {"payment-pool", AddressOf ApplicationLogicExamples.PaymentPool}
+        {"payment-pool", AddressOf ApplicationLogicExamples.PaymentPool},
+        {"stock-return", AddressOf ApplicationLogicExamples.StockReturn}
     }
 
     Public Function Main(ByVal args() As String) As Integer

@@ -205,7 +205,9 @@ Public Class DorleZaConstants
     ''' from 100 and members spelt alike (Dispatch/Despatch, with or without "_") share one value. CreatePallet and
     ''' CreatePacks, which Pallet.CreateNewPallet and Pack's receipting use, are the NewPallet and NewPack that
     ''' TransactionManager.Process handles. ReinstatePalletsOnScreen and ReinstatePacksOnScreen, whose trans pallets and
-    ''' packs ReinstatePackHelper hands over for bulk insert, are the BulkInsertTransactionRecords that does it.
+    ''' packs ReinstatePackHelper hands over for bulk insert, are the BulkInsertTransactionRecords that does it;
+    ''' ReturnInwardsPallet and ReturnInwardsPack, StockReturnHelper's returned pallets and packs, are the
+    ''' ReturnInwardsPalletTransaction and ReturnInwardsPackTransaction that return them.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -483,9 +485,9 @@ Public Class DorleZaConstants
         RepackHandlingUnitStore = 350
         Retip_Pack = 20
         RetipPack = 20
-        ReturnInwardsPack = 351
+        ReturnInwardsPack = ReturnInwardsPackTransaction
         ReturnInwardsPackTransaction = 352
-        ReturnInwardsPallet = 353
+        ReturnInwardsPallet = ReturnInwardsPalletTransaction
         ReturnInwardsPalletTransaction = 354
         ReturnPack = 355
         ReturnPackReversal = 356

@@ -20,7 +20,12 @@ Public Module Program
         {"picker-import", AddressOf ImportExamples.PickerImport},
         {"custom-file-import", AddressOf ImportExamples.CustomFileImport},
         {"receipt-import", AddressOf ImportExamples.ReceiptImport},
-        {"order-import", AddressOf ImportExamples.OrderImport}
+        {"order-import", AddressOf ImportExamples.OrderImport},
+        {"sales-invoice", AddressOf ApplicationLogicExamples.SalesInvoice},
+        {"sales-reinvoice", AddressOf ApplicationLogicExamples.SalesReinvoice},
+        {"reinstate-pallet", AddressOf ApplicationLogicExamples.ReinstatePallet},
+        {"payment-pool", AddressOf ApplicationLogicExamples.PaymentPool},
+        {"stock-return", AddressOf ApplicationLogicExamples.StockReturn}
     }
 
     Public Function Main(ByVal args() As String) As Integer

@@ -133,7 +133,8 @@ Public Class DorleZaConstants
 #Region "PalletStatusIndex"
     ''' <summary>
     ''' Pallet status ids (Pallet.PalletStatusId), valued as PalletStatus.PalletStatusIndex; the statuses it has no
-    ''' member for are numbered after it.
+    ''' member for are numbered after it. Provisional, the status ReinstatePackHelper gives a reinstated pallet, is
+    ''' InStore, the status moving the packs back onto it requires.
     ''' </summary>
     Public Enum PalletStatusIndex
         Allocated = 8
@@ -141,7 +142,7 @@ Public Class DorleZaConstants
         Onhold = 16
         Packed = 7
         PartDispatch = 17
-        Provisional = 18
+        Provisional = InStore
         ReadyToTip = 19
         Unlabelled = 20
         XFacilityDespatchError = 21
@@ -207,6 +208,10 @@ Public Class DorleZaConstants
     ''' pallets. Receipt (the receipt importer's and InwardsReceipt's packs moved onto pallets) is PalletisePack,
     ''' and ReceivePalletsToFacility (ReceiptPalletToFacility's pallets and packs linked to the receipt and put in
     ''' its facility) is NewReceipt.
+    ''' ReinstatePalletsOnScreen and ReinstatePacksOnScreen, whose trans pallets and
+    ''' packs ReinstatePackHelper hands over for bulk insert, are the BulkInsertTransactionRecords that does it;
+    ''' ReturnInwardsPallet and ReturnInwardsPack, StockReturnHelper's returned pallets and packs, are the
+    ''' ReturnInwardsPalletTransaction and ReturnInwardsPackTransaction that return them.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -471,9 +476,9 @@ Public Class DorleZaConstants
         ReceiveInwardsRecieptTransaction = 337
         ReceivePalletsToFacility = NewReceipt
         ReinstatePack = 339
-        ReinstatePacksOnScreen = 340
+        ReinstatePacksOnScreen = BulkInsertTransactionRecords
         ReinstatePalletLine = 341
-        ReinstatePalletsOnScreen = 342
+        ReinstatePalletsOnScreen = BulkInsertTransactionRecords
         RemoveCreditPacks = 343
         RemoveDebitPacks = 344
         RemoveFromReworkRun = 345
@@ -484,9 +489,9 @@ Public Class DorleZaConstants
         RepackHandlingUnitStore = 350
         Retip_Pack = 20
         RetipPack = 20
-        ReturnInwardsPack = 351
+        ReturnInwardsPack = ReturnInwardsPackTransaction
         ReturnInwardsPackTransaction = 352
-        ReturnInwardsPallet = 353
+        ReturnInwardsPallet = ReturnInwardsPalletTransaction
         ReturnInwardsPalletTransaction = 354
         ReturnPack = 355
         ReturnPackReversal = 356

@@ -5144,3 +5144,8 @@ FROM [dbo].[DespatchProductSummary] AS S INNER JOIN [dbo].[Product] AS P ON S.Pr
   LEFT OUTER JOIN [dbo].[Planting] AS PL ON B.PlantingId = PL.PlantingId
   LEFT OUTER JOIN [dbo].[SupplierModule] AS M ON PL.SupplierModuleId = M.SupplierModuleId
 GO
+-- i25/sales invoicing: SalesInvoice.GetDespatchLines (SalesInvoiceCreator.UpdateExistingDespatchesForInvoicing) reads a despatch's lines.
+CREATE VIEW [dbo].[vw_DespatchLinesForUpdate] AS
+SELECT OrderLine.DespatchId AS DespatchID, OrderLine.ProductID AS ProductId, Product.FruitPerPack, Product.Weight, OrderLine.Quantity, OrderLine.OrderLineID
+FROM [dbo].[OrderLine] INNER JOIN [dbo].[Product] ON OrderLine.ProductID = Product.ProductId;
+GO

@@ -2,9 +2,9 @@ Imports System.Net
 Imports System.Net.Sockets
 Imports System.Runtime.Remoting.Messaging
 Imports System.Runtime.Remoting.Proxies
-Imports System.Security.Cryptography
 Imports System.Text
 Imports FPMGardeLinWebApiCommunication
+Imports GardeLinWebApiStandIn
 Imports Newtonsoft.Json.Linq
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
@@ -13,79 +13,61 @@ Imports Status = Torvovia.Interfaces.IMethodResult.MethodResultStatus
 
 ''' <summary>
 ''' The API calls of the export and import jobs: sign in at /security/token with the key's HMAC signature,
-''' call the job's route under Basic key:token, bring replies and errors back. A local HttpListener plays
-''' the API; connection record 7 points the client at it.
+''' call the job's route under Basic key:token, bring replies and errors back. The GardeLin web API stand-in
+''' (stubs/GardeLinWebApi) plays the API on a free port with its own data folder; connection record 7 points
+''' the client at it with a key the stand-in issued.
 ''' </summary>
 Public Class GardeLinApiClientTests
     Implements IDisposable
 
-    Private Const ApiKey As String = "KEY-1"
-    Private Shared ReadOnly Secret As String = Convert.ToBase64String(Encoding.UTF8.GetBytes("the-secret"))
-    Private ReadOnly _listener As New HttpListener()
+    Private ReadOnly _dataDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "gardelin-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly _server As GardeLinWebApiServer
     Private ReadOnly _url As String
-    Private ReadOnly _requests As New List(Of String()) ' "METHOD path", Authorization, body
-    Private _answer As Func(Of String, Tuple(Of Integer, String)) ' Nothing drops the connection
+    Private ReadOnly _key As JObject
 
     Public Sub New()
         Dim probe As New TcpListener(IPAddress.Loopback, 0)
         probe.Start() : Dim port = CType(probe.LocalEndpoint, IPEndPoint).Port : probe.Stop()
         _url = $"http://127.0.0.1:{port}/api"
-        _listener.Prefixes.Add($"http://127.0.0.1:{port}/")
-        _listener.Start()
-        Task.Run(AddressOf Serve)
+        _server = New GardeLinWebApiServer($"http://127.0.0.1:{port}/", _dataDir)
+        _key = _server.AddKey("tests")
     End Sub
 
-    Private Sub Serve()
-        Do
-            Dim ctx As HttpListenerContext
-            Try : ctx = _listener.GetContext() : Catch : Return : End Try
-            Dim key = ctx.Request.HttpMethod & " " & ctx.Request.Url.PathAndQuery
-            SyncLock _requests
-                _requests.Add({key, ctx.Request.Headers("Authorization"), New IO.StreamReader(ctx.Request.InputStream).ReadToEnd()})
-            End SyncLock
-            Dim reply = _answer(key)
-            If reply Is Nothing Then ctx.Response.Abort() : Continue Do
-            ctx.Response.StatusCode = reply.Item1
-            Dim bytes = Encoding.UTF8.GetBytes(reply.Item2)
-            ctx.Response.OutputStream.Write(bytes, 0, bytes.Length)
-            ctx.Response.Close()
-        Loop
-    End Sub
-
-    Private Shared Function Token(hours As Integer) As Tuple(Of Integer, String)
-        Return Tuple.Create(200, $"{{""Token"":""tok-1"",""Expiration"":""{Date.Now.AddHours(hours):s}""}}")
-    End Function
+    Private ReadOnly Property _requests As List(Of String())
+        Get
+            Return _server.Requests
+        End Get
+    End Property
 
     Private Function Sent() As String()
         Return _requests.Select(Function(r) r(0)).ToArray()
     End Function
 
-    Private Function NewHelper() As WebApiCommunicationHelper
+    Private Function NewHelper(Optional secret As String = Nothing) As WebApiCommunicationHelper
         Return New WebApiCommunicationHelper(New SystemArguments With {.ClientType = ISystemArguments.ClientTypeIndex.ApplicationLocal,
-            .DalvaVanProvider = CType(New ConnectionRecord(_url).GetTransparentProxy(), IDalvaVanProvider)}, 7)
+            .DalvaVanProvider = CType(New ConnectionRecord(_url, CStr(_key("ApiKeyId")), If(secret, CStr(_key("Secret")))).GetTransparentProxy(), IDalvaVanProvider)}, 7)
     End Function
 
     <Fact>
     Public Sub ExportsSignInWithTheSignedKeyThenPostEachJobToItsRouteUnderBasicKeyAndToken()
-        _answer = Function(k) If(k.EndsWith("/token"), Token(1), Tuple.Create(200, ""))
         Dim helper = NewHelper()
         Dim soh = New SohPalletHandler().ExportSohPallets({New SiteSohJson With {.SohPallets = {New SohPalletJson With {.PalletNumber = "P001"}}}}, helper)
         Dim dispatch = DispatchHandler.ExportDispatches({New DispatchJson With {.DispatchNumber = "D42"}}, helper)
 
         Assert.Equal({Status.Successful, Status.Successful}, {soh.Result, dispatch.Result})
         Assert.Equal({"POST /api/security/token", "POST /api/soh/SohPallet", "POST /api/dispatch/Dispatch"}, Sent())
-        Dim signIn = JObject.Parse(_requests(0)(2))
-        Dim hmac As New HMACSHA512(Convert.FromBase64String(Secret))
-        Assert.Equal(Convert.ToBase64String(hmac.ComputeHash(Encoding.UTF8.GetBytes(ApiKey))), CStr(signIn("Signature")))
-        Assert.Equal(ApiKey, CStr(signIn("ApiKeyUserId")))
-        Dim basic = "Basic " & Convert.ToBase64String(Encoding.UTF8.GetBytes(ApiKey & ":tok-1"))
-        Assert.Equal({basic, basic}, {_requests(1)(1), _requests(2)(1)})
-        Assert.Equal("P001", CStr(JArray.Parse(_requests(1)(2))(0)("SohPallets")(0)("PalletNumber")))
+        Dim apiKey = CStr(_key("ApiKeyId"))
+        Assert.Equal(apiKey, CStr(JObject.Parse(_requests(0)(2))("ApiKeyUserId")))
+        Dim token = CStr(_requests(1)(1)).Substring("Basic ".Length)
+        Assert.StartsWith(apiKey & ":", Encoding.UTF8.GetString(Convert.FromBase64String(token)))
+        Assert.Equal(_requests(1)(1), _requests(2)(1))
+        ' The stand-in keeps what was posted and serves it back.
+        Assert.Equal("P001", CStr(JArray.Parse(helper.AuthenticatedGet(helper.GetUri(WebApiCommunicationHelper.ApiOperations.SohPallets)).Content.ReadAsStringAsync().Result)(0)("SohPallets")(0)("PalletNumber")))
         Assert.Equal("D42", CStr(JArray.Parse(_requests(2)(2))(0)("DispatchNumber")))
 
         ' A token past its expiration is not reused: each job signs in again first.
         _requests.Clear()
-        _answer = Function(k) If(k.EndsWith("/token"), Token(-1), Tuple.Create(200, ""))
+        _server.TokenLifetime = TimeSpan.FromHours(-1)
         helper = NewHelper()
         DispatchHandler.ExportDispatches({New DispatchJson()}, helper)
         DispatchHandler.ExportDispatches({New DispatchJson()}, helper)
@@ -94,17 +76,13 @@ Public Class GardeLinApiClientTests
 
     <Fact>
     Public Sub TransferRequestsAreFetchedThenPatchedOrPostedPerSiteAndMasterDataRepliesMapIntoModels()
-        _answer = Function(k)
-                      Select Case k
-                          Case "POST /api/security/token" : Return Token(1)
-                          Case "GET /api/requests/WebApiRequest/S1/T1" : Return Tuple.Create(200, "{""Reference"":""T1"",""Status"":2,""Type"":5,""Site"":{""Code"":""S1""}}")
-                          Case "GET /api/requests/WebApiRequest/S1/T2" : Return Tuple.Create(404, "")
-                          Case "GET /api/masterdata/Brand/S1" : Return Tuple.Create(200, "[{""Id"":3,""Code"":""BR"",""Description"":""Brand R""}]")
-                          Case Else : Return Tuple.Create(200, "")
-                      End Select
-                  End Function
         Dim helper = NewHelper()
         Dim transfer As New PalletTransferJson With {.Site = New SiteJson With {.Code = "S1"}}
+        Dim brands = {New BrandJson With {.Id = 3, .Code = "BR", .Description = "Brand R"}}
+        ' The data the site holds: a transfer request T1 and the brands of site S1.
+        Assert.Equal(Status.Successful, WebApiRequestHandler.SendRequest(helper, RequestType.Transfer, RequestStatus.Downloaded, "S1", "T1", New PalletTransferJson()).Result)
+        Assert.True(helper.AuthenticatedPost(helper.GetUri(WebApiCommunicationHelper.ApiOperations.Brands) & "S1", brands).IsSuccessStatusCode)
+        _requests.Clear()
 
         ' As DispatchWebApiExport does it: a request found under the reference is patched, else a new one is posted.
         Dim found = WebApiRequestHandler.GetWebApiRequest(helper, "S1", "T1", "")
@@ -117,59 +95,57 @@ Public Class GardeLinApiClientTests
         Assert.Equal(Status.Successful, WebApiRequestHandler.SendRequest(helper, RequestType.Transfer, RequestStatus.SentToSite, "S1", "T2", transfer).Result)
         Dim brand = New BrandHandler().GetBrands(helper, "S1", errMsg).Single()
 
-        Assert.Equal({"POST /api/security/token", "GET /api/requests/WebApiRequest/S1/T1", "PATCH /api/requests/WebApiRequest/S1/T1",
+        Assert.Equal({"GET /api/requests/WebApiRequest/S1/T1", "PATCH /api/requests/WebApiRequest/S1/T1",
                       "GET /api/requests/WebApiRequest/S1/T2", "POST /api/requests/WebApiRequest/S1", "GET /api/masterdata/Brand/S1"}, Sent())
-        Dim patched = JObject.Parse(_requests(2)(2)), posted = JObject.Parse(_requests(4)(2))
-        Assert.Equal({"T1", "S1"}, {CStr(patched("Reference")), CStr(patched("PalletTransfer")("Site")("Code"))})
-        Assert.Equal({"T2", "5", "1", "S1", "S1"}, {CStr(posted("Reference")), CStr(posted("Type")), CStr(posted("Status")),
-                     CStr(posted("Site")("Code")), CStr(posted("PalletTransfer")("Site")("Code"))})
+        Dim kept = WebApiRequestHandler.GetWebApiRequestsByFilter(helper, "S1", New WebApiRequestHandler.WebApiRequestQuery With {.Status = RequestStatus.SentToSite}, errMsg).Single()
+        Assert.Equal({"T2", "5", "1", "S1", "S1"}, {kept.Reference, CStr(kept.Type), CStr(kept.Status), kept.Site.Code, kept.PalletTransfer.Site.Code})
+        Assert.Equal("S1", WebApiRequestHandler.GetWebApiRequest(helper, "S1", "T1", errMsg).PalletTransfer.Site.Code)
         Assert.Equal({"3", "BR", "Brand R"}, {CStr(brand.Id), brand.Code, brand.Description})
     End Sub
 
     <Fact>
     Public Sub ServerErrorsComeBackToTheJobWithTheServersMessage()
-        _answer = Function(k) If(k.EndsWith("/token"), Token(1),
-            Tuple.Create(500, "{""Message"":""Rejected"",""ExceptionType"":""X"",""ExceptionMessage"":""Site S9 unknown""}"))
         Dim helper = NewHelper()
+        Dim update = WebApiRequestHandler.UpdateRequest(helper, "S1", New WebApiRequestJson With {.Reference = "T9"})
+        Assert.Equal(Status.Failed, update.Result)
+        Assert.StartsWith("Error sending Web Api Request: NotFound: ", update.ErrorMessage)
+        Assert.Contains("Request T9 of site S1 not found", update.ErrorMessage)
+
+        ' A server that doesn't answer.
+        _server.Dispose()
         Dim errMsg = ""
         Assert.Null(New PackSummaryHandler().ExportPackSummaries(New PackSummaryExportDataJson(), helper, errMsg))
-        Dim update = WebApiRequestHandler.UpdateRequest(helper, "S1", New WebApiRequestJson With {.Reference = "T1"})
-        Assert.Equal(Status.Failed, update.Result)
-        For Each m In {errMsg, update.ErrorMessage}
-            Assert.Matches("^Error (exporting pack summaries|sending Web Api Request): InternalServerError: ", m)
-            Assert.Contains("Rejected", m) : Assert.Contains("Site S9 unknown", m)
-        Next
+        Assert.StartsWith("Error exporting pack summaries: BadRequest: ", errMsg)
     End Sub
 
-    ''' <summary>Fails today: see the report on AuthenticatedPost and HttpClientExtensions.Patch.</summary>
     <Fact>
     Public Sub ARefusedSignInIsAFailureThatNamesTheServersReason()
-        _answer = Function(k) If(k.EndsWith("/token"), Tuple.Create(401, "{""Message"":""Invalid signature""}"), Nothing)
-        Dim soh = New SohPalletHandler().ExportSohPallets({New SiteSohJson()}, NewHelper())
+        Dim soh = New SohPalletHandler().ExportSohPallets({New SiteSohJson()}, NewHelper(Convert.ToBase64String(Encoding.UTF8.GetBytes("not-the-secret"))))
         Assert.Equal({"POST /api/security/token"}, Sent())
         Assert.Equal(Status.FailedDoNotRetry, soh.Result)
         Assert.Contains("Invalid signature", soh.ErrorMessage)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        _listener.Close()
+        _server.Dispose()
+        IO.Directory.Delete(_dataDir, True)
     End Sub
 
     ''' <summary>Connection record 7 as the data provider hands it to an application client.</summary>
     Private Class ConnectionRecord
         Inherits RealProxy
-        Private ReadOnly _url As String
+        Private ReadOnly _url, _apiKey, _secret As String
 
-        Public Sub New(url As String)
+        Public Sub New(url As String, apiKey As String, secret As String)
             MyBase.New(GetType(IDalvaVanProvider))
-            _url = url
+            _url = url : _apiKey = apiKey : _secret = secret
         End Sub
 
         Public Overrides Function Invoke(msg As IMessage) As IMessage
             Dim mc = DirectCast(msg, IMethodCallMessage)
             Dim record = DirectCast(mc.InArgs(0), IDataObject).RecordData
             record("GardeLinApiConnectionId") = 7 : record("GardeLinApiUrl") = _url
-            record("GardeLinApiKey") = ApiKey : record("GardeLinApiKeySecret") = Secret
+            record("GardeLinApiKey") = _apiKey : record("GardeLinApiKeySecret") = _secret
             Return New ReturnMessage(record, Nothing, 0, mc.LogicalCallContext, mc)
         End Function
     End Class

@@ -9,6 +9,10 @@ Public Module Program
 
     ''' <summary>The commands by name; each takes the system arguments and its own arguments, and returns the exit code.</summary>
     Private ReadOnly Commands As New Dictionary(Of String, Func(Of ISystemArguments, String(), Integer))(StringComparer.OrdinalIgnoreCase) From {
+        {"gardelin-connect", AddressOf WebApi.GardeLinConnect},
+        {"gardelin-put", AddressOf WebApi.GardeLinPut},
+        {"gardelin-masterdata-import", AddressOf WebApi.GardeLinMasterDataImport},
+        {"freshplatform-connect", AddressOf WebApi.FreshPlatformConnect}
     }
 
     Public Function Main(ByVal args() As String) As Integer

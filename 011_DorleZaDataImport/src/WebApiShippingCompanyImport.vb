@@ -25,8 +25,9 @@ Public Class WebApiShippingCompanyImport
         Exit Sub
       End If
 
-      ' The JSON Code is the name looked up here, while the stored name comes from Description.
-      Dim res As IMethodResult = feed.OpenRecordByShippingCompanyName(jsonObje.Code)
+      ' Looked up by the name it is stored under, the Description (the table has no code column), so a
+      ' second import finds the record the first one made.
+      Dim res As IMethodResult = feed.OpenRecordByShippingCompanyName(jsonObje.Description)
       If res.Result <> IMethodResult.MethodResultStatus.Successful Then feed.AddNew()
 
       feed.ShippingCompanyName = jsonObje.Description

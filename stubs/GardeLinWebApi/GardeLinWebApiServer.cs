@@ -59,6 +59,13 @@ namespace GardeLinWebApiStandIn
             return key;
         }
 
+        /// <summary>The first key kept in the data folder, or Nothing.</summary>
+        public JObject FirstKey()
+        {
+            var keys = List("security/apikey", new System.Collections.Specialized.NameValueCollection());
+            return keys == null ? null : (JObject)JArray.Parse(keys).FirstOrDefault();
+        }
+
         private void Serve()
         {
             while (_listener.IsListening)

@@ -1,0 +1,133 @@
+Imports FPMGardeLinWebApiCommunication
+Imports DorleZa.DataExport
+Imports DorleZa.DataImport
+Imports Newtonsoft.Json
+Imports Newtonsoft.Json.Linq
+
+''' <summary>
+''' The jobs that talk to the GardeLin/FPM web API (006) and the FreshPlatform quality API (012), each against its
+''' stand-in (scripts/webapi-start gardelin|freshplatform). The jobs find the servers through what they read: the
+''' GardeLinApiConnection row that gardelin-connect makes (code EXAMPLE) and AppRegistry's FreshPlatformApiUrl that
+''' freshplatform-connect sets; gardelin-put and the data files in examples/data/ make the data a job works on.
+''' </summary>
+Public Module WebApi
+
+    Private Const ConnectionCode As String = "EXAMPLE"
+
+#Region " Settings and data "
+
+    ''' <summary>
+    ''' gardelin-connect &lt;api url&gt; &lt;key&gt; &lt;secret&gt; &lt;facility code&gt;...: the connection row EXAMPLE at that url
+    ''' with the key the API issued (scripts/webapi-start gardelin prints it), and its facilities (made when missing).
+    ''' </summary>
+    Public Function GardeLinConnect(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim connection = FindConnection(sysArgs)
+        If connection Is Nothing Then
+            connection = New GardeLinApiConnection(sysArgs)
+            connection.AddNew()
+            connection.GardeLinApiConnectionCode = ConnectionCode
+        End If
+        connection.GardeLinApiUrl = args(0)
+        connection.GardeLinApiKey = args(1)
+        connection.GardeLinApiKeySecret = args(2)
+        If Not Saved(connection.SaveRecord()) Then Return 1
+        Registry.AppReg(sysArgs).DefaultGardeLinApiConnectionId = CInt(connection.ID)
+        ' The settings the customer import reads: the entity type and the address type of the customers it makes.
+        If Registry.AppReg(sysArgs).DefaultGardeLinEntityTypeId <= 0 Then
+            Dim entityType As New EntityType(sysArgs)
+            entityType.AddNew()
+            entityType.EntityTypeDescription = "GardeLin customer"
+            If Not Saved(entityType.SaveRecord()) Then Return 1
+            Registry.AppReg(sysArgs).DefaultGardeLinEntityTypeId = CInt(entityType.ID)
+            Dim addressType As New EntityAddressType(sysArgs)
+            addressType.AddNew()
+            addressType.EntityAddressTypeDescription = "Despatch"
+            If Not Saved(addressType.SaveRecord()) Then Return 1
+            Registry.AppReg(sysArgs).DefaultDespatchAddressType = CInt(addressType.ID)
+        End If
+        For Each code In args.Skip(3)
+            Dim facility = ExampleFacility(sysArgs, code)
+            If GardeLinApiConnectionFacility.GetItems(sysArgs, Nothing, CInt(connection.ID)).Any(Function(f) f.FacilityCode = code) Then Continue For
+            Dim link As New GardeLinApiConnectionFacility(sysArgs)
+            link.AddNew()
+            link.GardeLinApiConnectionId = CInt(connection.ID)
+            link.FacilityId = CInt(facility.ID)
+            If Not Saved(link.SaveRecord()) Then Return 1
+        Next
+        Console.WriteLine($"GardeLinApiConnection {connection.ID} {ConnectionCode}: {connection.GardeLinApiUrl}, key {args(1)}, facilities {String.Join(" ", args.Skip(3))}")
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' gardelin-put &lt;file.json&gt;: the site's data on the API, as the site would have sent it: each member of the
+    ''' file is a route under the API url and the JSON posted to it (signed in with the connection's key).
+    ''' </summary>
+    Public Function GardeLinPut(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim helper = NewHelper(sysArgs)
+        For Each route As JProperty In JObject.Parse(IO.File.ReadAllText(args(0))).Properties()
+            Dim response = helper.AuthenticatedPost(helper.WebApiUrl & "/" & route.Name, route.Value)
+            Console.WriteLine($"POST {route.Name}: {CInt(response.StatusCode)} {WebApiCommunicationHelper.GetResponseErrorMessage(response)}")
+            If Not response.IsSuccessStatusCode Then Return 1
+        Next
+        Return 0
+    End Function
+
+    ''' <summary>freshplatform-connect &lt;api url&gt;: the quality settings that QualityManagerInterfaceFactory reads.</summary>
+    Public Function FreshPlatformConnect(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Registry.AppReg(sysArgs).FreshPlatformApiUrl = args(0)
+        Registry.AppReg(sysArgs).UseFreshPlatformQuality = True
+        Console.WriteLine("FreshPlatformApiUrl " & args(0) & ", UseFreshPlatformQuality True")
+        Return 0
+    End Function
+
+#End Region
+
+#Region " Jobs "
+
+    ''' <summary>gardelin-masterdata-import &lt;site&gt; &lt;PROD|MISC|SUPP|DISP|PALIND&gt;...: GardeLinWebApiMasterDataImport.ImportMasterData.</summary>
+    Public Function GardeLinMasterDataImport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim import As New GardeLinWebApiMasterDataImport(sysArgs)
+        AddHandler import.MessageChanged, Sub(m) Console.WriteLine(m)
+        AddHandler import.ProgressChanged, Sub(p, m) If m <> "" Then Console.WriteLine(m)
+        Return Report(import.ImportMasterData(CInt(FindConnection(sysArgs).ID), args(0), New HashSet(Of String)(args.Skip(1))))
+    End Function
+
+#End Region
+
+#Region " Helpers "
+
+    Private Function FindConnection(ByVal sysArgs As ISystemArguments) As GardeLinApiConnection
+        Return New GardeLinApiConnection(sysArgs).ListAsGardeLinApiConnections.FirstOrDefault(Function(c) c.GardeLinApiConnectionCode = ConnectionCode)
+    End Function
+
+    Private Function NewHelper(ByVal sysArgs As ISystemArguments) As WebApiCommunicationHelper
+        Return New WebApiCommunicationHelper(sysArgs, CInt(FindConnection(sysArgs).ID))
+    End Function
+
+    ''' <summary>The facility of that code, made when missing.</summary>
+    Private Function ExampleFacility(ByVal sysArgs As ISystemArguments, ByVal code As String) As Facility
+        Dim facility As New Facility(sysArgs)
+        If facility.OpenRecordByFacilityCode(code).Result <> IMethodResult.MethodResultStatus.Success Then
+            facility.AddNew()
+            facility.FacilityCode = code
+            facility.FacilityDescription = "Site " & code
+            Saved(facility.SaveRecord())
+        End If
+        Return facility
+    End Function
+
+    Private Function Saved(ByVal result As IMethodResult) As Boolean
+        If result.Result = IMethodResult.MethodResultStatus.Success Then Return True
+        Console.Error.WriteLine(result.ErrorMessage & result.ToValidationString())
+        Return False
+    End Function
+
+    Private Function Report(ByVal result As IMethodResult) As Integer
+        Dim ok = result.Result = IMethodResult.MethodResultStatus.Success OrElse result.Result = IMethodResult.MethodResultStatus.Successful
+        Console.WriteLine(If(ok, "done", $"failed ({CInt(result.Result)}): {result.ErrorMessage}"))
+        Return If(ok, 0, 1)
+    End Function
+
+#End Region
+
+End Module

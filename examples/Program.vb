@@ -12,7 +12,8 @@ Public Module Program
         {"gardelin-connect", AddressOf WebApi.GardeLinConnect},
         {"gardelin-put", AddressOf WebApi.GardeLinPut},
         {"gardelin-masterdata-import", AddressOf WebApi.GardeLinMasterDataImport},
-        {"freshplatform-connect", AddressOf WebApi.FreshPlatformConnect}
+        {"freshplatform-connect", AddressOf WebApi.FreshPlatformConnect},
+        {"packrun-rejects", AddressOf WebApi.PackrunRejects}
     }
 
     Public Function Main(ByVal args() As String) As Integer

@@ -72,11 +72,34 @@ Public Module WebApi
         Return 0
     End Function
 
-    ''' <summary>freshplatform-connect &lt;api url&gt;: the quality settings that QualityManagerInterfaceFactory reads.</summary>
+    ''' <summary>
+    ''' freshplatform-connect &lt;api url&gt; &lt;facility&gt; &lt;assessment type id&gt; &lt;platform facility&gt; &lt;attribute type id&gt;...:
+    ''' the quality settings that QualityManagerInterfaceFactory reads, and the facility's packrun report configuration
+    ''' (type 1) with a filter per attribute type, which QualityManagerInterfaceFreshPlatform reads.
+    ''' </summary>
     Public Function FreshPlatformConnect(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
         Registry.AppReg(sysArgs).FreshPlatformApiUrl = args(0)
         Registry.AppReg(sysArgs).UseFreshPlatformQuality = True
-        Console.WriteLine("FreshPlatformApiUrl " & args(0) & ", UseFreshPlatformQuality True")
+        Dim config As New FreshPlatformReportConfiguration(sysArgs)
+        Dim existing As New FreshPlatformReportConfiguration.FilterArguments()
+        existing.FreshPlatformReportTypeId("=") = FreshPlatformReportType.FreshPlatformReportTypeIndex.RejectAnalysis
+        existing.Facilityid("=") = CInt(ExampleFacility(sysArgs, args(1)).ID)
+        If config.OpenRecordByFilterArguments(existing).Result <> IMethodResult.MethodResultStatus.Success Then config.AddNew()
+        config.FreshPlatformReportTypeId = FreshPlatformReportType.FreshPlatformReportTypeIndex.RejectAnalysis
+        config.Facilityid = CInt(ExampleFacility(sysArgs, args(1)).ID)
+        config.FreshPlatformAssessmentTypeId = CInt(args(2))
+        config.FreshPlatformFacility = args(3)
+        If Not Saved(config.SaveRecord()) Then Return 1
+        For Each attributeTypeId In args.Skip(4)
+            If config.FreshPlatformReportFilters.Any(Function(f) f.FreshPlatformReportAttributeTypeId = CInt(attributeTypeId)) Then Continue For
+            Dim filter As New FreshPlatformReportFilter(sysArgs)
+            filter.AddNew()
+            filter.FreshPlatformReportConfigurationId = CInt(config.ID)
+            filter.FreshPlatformReportFilterTypeId = FreshPlatformReportFilterType.FreshPlatformReportFilterTypeIndex.Packrun
+            filter.FreshPlatformReportAttributeTypeId = CInt(attributeTypeId)
+            If Not Saved(filter.SaveRecord()) Then Return 1
+        Next
+        Console.WriteLine($"FreshPlatformApiUrl {args(0)}, UseFreshPlatformQuality True; configuration {config.ID} of {args(1)}: assessment type {args(2)} at {args(3)}, attribute types {String.Join(" ", args.Skip(4))}")
         Return 0
     End Function
 
@@ -90,6 +113,31 @@ Public Module WebApi
         AddHandler import.MessageChanged, Sub(m) Console.WriteLine(m)
         AddHandler import.ProgressChanged, Sub(p, m) If m <> "" Then Console.WriteLine(m)
         Return Report(import.ImportMasterData(CInt(FindConnection(sysArgs).ID), args(0), New HashSet(Of String)(args.Skip(1))))
+    End Function
+
+    ''' <summary>
+    ''' packrun-rejects &lt;facility&gt; [packrun code]: the packrun report's reject analysis
+    ''' (PackRunReportHelper.CreateRejectAnalysisReport), its findings fetched from the quality platform; without a code
+    ''' a new packrun of the facility is made (its code printed).
+    ''' </summary>
+    Public Function PackrunRejects(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim packrun As New Packrun(sysArgs)
+        If args.Length < 2 OrElse packrun.OpenRecordByPackrunCode(args(1)).Result <> IMethodResult.MethodResultStatus.Success Then
+            Dim payRun As New PaymentRun(sysArgs) With {.PaymentRunNumber = "QM" & Date.Now.ToString("HHmmss")}
+            If Not Saved(payRun.SaveRecord()) Then Return 1
+            packrun = New Packrun(sysArgs)
+            packrun.AddNew()
+            packrun.FacilityId = CInt(ExampleFacility(sysArgs, args(0)).ID)
+            packrun.PaymentRunId = CInt(payRun.ID)
+            If Not Saved(packrun.SaveRecord()) Then Return 1
+            Console.WriteLine($"packrun {packrun.PackrunCode} made ({packrun.ID})")
+        End If
+        Dim rejects = New DorleZa.Reporting.PackRunReportHelper(sysArgs).CreateRejectAnalysisReport(True, CInt(packrun.ID), 0)
+        For Each row As DataRow In rejects.Rows
+            Console.WriteLine(String.Join(" | ", rejects.Columns.Cast(Of DataColumn).Select(Function(c) $"{c.ColumnName} {row(c)}")))
+        Next
+        Console.WriteLine($"{rejects.Rows.Count} reject rows")
+        Return 0
     End Function
 
 #End Region

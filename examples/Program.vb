@@ -25,7 +25,12 @@ Public Module Program
         {"sales-reinvoice", AddressOf ApplicationLogicExamples.SalesReinvoice},
         {"reinstate-pallet", AddressOf ApplicationLogicExamples.ReinstatePallet},
         {"payment-pool", AddressOf ApplicationLogicExamples.PaymentPool},
-        {"stock-return", AddressOf ApplicationLogicExamples.StockReturn}
+        {"stock-return", AddressOf ApplicationLogicExamples.StockReturn},
+        {"gardelin-connect", AddressOf WebApi.GardeLinConnect},
+        {"gardelin-put", AddressOf WebApi.GardeLinPut},
+        {"gardelin-masterdata-import", AddressOf WebApi.GardeLinMasterDataImport},
+        {"freshplatform-connect", AddressOf WebApi.FreshPlatformConnect},
+        {"packrun-rejects", AddressOf WebApi.PackrunRejects}
     }
 
     Public Function Main(ByVal args() As String) As Integer

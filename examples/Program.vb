@@ -9,6 +9,7 @@ Public Module Program
 
     ''' <summary>The commands by name; each takes the system arguments and its own arguments, and returns the exit code.</summary>
     Private ReadOnly Commands As New Dictionary(Of String, Func(Of ISystemArguments, String(), Integer))(StringComparer.OrdinalIgnoreCase) From {
+        {"po-download", AddressOf SftpExamples.PurchaseOrderDownload}
     }
 
     Public Function Main(ByVal args() As String) As Integer

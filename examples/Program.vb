@@ -9,7 +9,8 @@ Public Module Program
 
     ''' <summary>The commands by name; each takes the system arguments and its own arguments, and returns the exit code.</summary>
     Private ReadOnly Commands As New Dictionary(Of String, Func(Of ISystemArguments, String(), Integer))(StringComparer.OrdinalIgnoreCase) From {
-        {"po-download", AddressOf SftpExamples.PurchaseOrderDownload}
+        {"po-download", AddressOf SftpExamples.PurchaseOrderDownload},
+        {"b2be-upload", AddressOf SftpExamples.B2beUpload}
     }
 
     Public Function Main(ByVal args() As String) As Integer

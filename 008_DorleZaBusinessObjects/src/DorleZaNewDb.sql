@@ -5066,3 +5066,31 @@ GO
 INSERT INTO [dbo].[UnitOfMeasure] ([UnitOfMeasureId], [UnitOfMeasureCode], [UnitOfMeasureDescription]) VALUES
   (1, 'Kgs', 'Kgs'), (2, 'Unit', 'Unit'), (3, 'Bin', 'Bin'), (4, 'Tonnes', 'Tonnes');
 GO
+-- issue 24 / B2Be EDI upload (010 B2beEdiExport.ExportEdiFile reads vw_B2beEdiExport): a row per order line of a despatch
+-- and address of the despatching facility's entity (EntityAddressId, the vendor address the export picks by type);
+-- the vendor is the source facility, the customer the order's customer at the despatch's delivery address.
+CREATE VIEW [dbo].[vw_B2beEdiExport] AS
+SELECT d.DespatchID, d.DespatchRef AS InvoiceNumber, d.EdiVersionNumber AS InvoiceVersion, o.PONumber, o.VersionNo AS POVersion,
+  o.OrderDate, d.DespatchDate AS DispatchDate, f.EDIName, cg.VendorNumber AS VendorCode, f.GSTNumber AS VendorTaxCode,
+  va.ExternalCode AS VendorAddressCode, va.StreetNumber AS VendorStreetNumber, va.StreetRoad AS VendorStreet, va.Suburb AS VendorSuburb,
+  va.CityTown AS VendorCity, va.Region AS VendorState, va.PostalCode AS VendorPostCode, va.Country AS VendorCountry, f.Phone AS VendorPhone,
+  c.ExternalCustomerCode AS CustomerCode, ca.ExternalCode AS CustomerAddressCode, ca.StreetNumber AS CustomerStreetNumber,
+  ca.StreetRoad AS CustomerStreet, ca.Suburb AS CustomerSuburb, ca.CityTown AS CustomerCity, ca.Region AS CustomerState,
+  ca.PostalCode AS CustomerPostCode, ca.Country AS CustomerCountry, cur.CurrencyCode, o.ExchangeRate AS FXRate, g.Rate AS GSTRate,
+  o.Comment, p.ExternalProductCode AS ProductCode, p.ProductDescription, p.ProductCode AS InternalProductCode,
+  p.ExternalProductBarCode AS GTIN, p.FruitPerPack AS ProductCount, u.OrderUnitTypeCode AS UOM, ol.Quantity,
+  ol.PricePerUnit AS UnitPrice, ol.GSTApplicable AS ProductGSTApplicable, d.TransportCost, d.GSTApplicable AS TransportGSTApplicable,
+  va.EntityAddressTypeId AS VendorAddressTypeId, o.OrderID, o.OrderNumber, va.EntityAddressId, ol.OrderLineID
+FROM [dbo].[Despatch] d
+  INNER JOIN [dbo].[Order] o ON o.OrderID = d.OrderID
+  INNER JOIN [dbo].[OrderLine] ol ON ol.DespatchId = d.DespatchID
+  INNER JOIN [dbo].[Product] p ON p.ProductId = ol.ProductID
+  INNER JOIN [dbo].[Customer] c ON c.CustomerID = o.CustomerID
+  INNER JOIN [dbo].[Facility] f ON f.FacilityId = d.SourceFacilityId
+  INNER JOIN [dbo].[EntityAddress] va ON va.EntityId = f.EntityId
+  LEFT JOIN [dbo].[CustomerGroup] cg ON cg.CustomerGroupID = c.CustomerGroupID
+  LEFT JOIN [dbo].[EntityAddress] ca ON ca.EntityAddressId = d.EntityAddressID
+  LEFT JOIN [dbo].[Currency] cur ON cur.CurrencyId = o.CurrencyId
+  LEFT JOIN [dbo].[OrderUnitType] u ON u.OrderUnitTypeID = ol.OrderUnitTypeID
+  LEFT JOIN [dbo].[GSTRate] g ON d.DespatchDate BETWEEN g.StartDate AND g.EndDate;
+GO

@@ -740,8 +740,10 @@ Public Class B2beEdiExport
 
     Private Function UploadFileUsingWinscp(filePath As String, ByRef errMsg As String) As Boolean
         Try
-            ' Port 22 is fixed here; the host key fingerprint comes from the registry.
-            FtpFileUploader.UploadFileUsingSFTP(filePath, _server, _username, _password, _server, False, 22, _sftpFingerprint)
+            ' Host and port come from the format's url (port 22 when it names none), and the file goes into the
+            ' sign-in's start folder; the host key fingerprint comes from the registry.
+            Dim sftpUri = BusinessObjects.Util.ParseSFTPUri(_server)
+            FtpFileUploader.UploadFileUsingSFTP(filePath, sftpUri.Host, _username, _password, String.Empty, False, sftpUri.Port, _sftpFingerprint)
             Return True
         Catch ex As Exception
             errMsg = ex.Message

@@ -30,7 +30,9 @@ Public Module Program
         {"gardelin-put", AddressOf WebApi.GardeLinPut},
         {"gardelin-masterdata-import", AddressOf WebApi.GardeLinMasterDataImport},
         {"freshplatform-connect", AddressOf WebApi.FreshPlatformConnect},
-        {"packrun-rejects", AddressOf WebApi.PackrunRejects}
+        {"packrun-rejects", AddressOf WebApi.PackrunRejects},
+        {"po-download", AddressOf SftpExamples.PurchaseOrderDownload},
+        {"b2be-upload", AddressOf SftpExamples.B2beUpload}
     }
 
     Public Function Main(ByVal args() As String) As Integer

@@ -5066,3 +5066,30 @@ GO
 INSERT INTO [dbo].[UnitOfMeasure] ([UnitOfMeasureId], [UnitOfMeasureCode], [UnitOfMeasureDescription]) VALUES
   (1, 'Kgs', 'Kgs'), (2, 'Unit', 'Unit'), (3, 'Bin', 'Bin'), (4, 'Tonnes', 'Tonnes');
 GO
+-- i18 palletising (GetScannedPallet, Pallet.GetPalletPacks; 017's pallet cards): the packs of a pallet
+CREATE VIEW [dbo].[vw_PalletPacks] AS
+SELECT pk.PackID, pk.PackNumber, pk.PackedOnDate, pk.BestBeforeDate, pk.DisplayUntilDate, pk.ProductID AS ProductId,
+  pr.ProductCode AS Product, pr.ProductDescription, pk.PalletID, pa.PalletNumber, pd.ProduceImage, ps.ProductSizeCode,
+  hu.HandlingUnitCode, hu.FillByWeight, pr.InwardsProduct, pk.Weight, b.BatchCode, o.OrderNumber, r.PackrunCode,
+  pl.PlantingCode, sm.SupplierModuleDescription, s.SupplierCode, m.MarketerCode, sv.SubVarietyCode, pk.HarvestDate,
+  pr.FruitPerPack, pr.ReportingUnitID, q.LotNumber, g.GradeCode, br.BrandCode, pk.FairTrade, pk.TempPalletId
+FROM dbo.Pack pk
+  LEFT JOIN dbo.Pallet pa ON pa.PalletId = pk.PalletID
+  LEFT JOIN dbo.Product pr ON pr.ProductId = pk.ProductID
+  LEFT JOIN dbo.Produce pd ON pd.ProduceId = pr.ProduceId
+  LEFT JOIN dbo.ProductSize ps ON ps.ProductSizeId = pr.ProductSizeId
+  LEFT JOIN dbo.HandlingUnit hu ON hu.HandlingUnitId = pr.HandlingUnitId
+  LEFT JOIN dbo.Grade g ON g.GradeId = pr.GradeId
+  LEFT JOIN dbo.Brand br ON br.BrandId = pr.BrandID
+  LEFT JOIN dbo.Batch b ON b.BatchId = pk.BatchId
+  LEFT JOIN dbo.PackJob j ON j.PackJobID = pk.PackJobID
+  LEFT JOIN dbo.Packrun r ON r.PackrunId = j.PackrunID
+  LEFT JOIN dbo.OrderLine ol ON ol.OrderLineID = pk.PackedOrderLineID
+  LEFT JOIN dbo.[Order] o ON o.OrderID = ol.OrderID
+  LEFT JOIN dbo.Planting pl ON pl.PlantingId = pk.PlantingID
+  LEFT JOIN dbo.SupplierModule sm ON sm.SupplierModuleId = pl.SupplierModuleId
+  LEFT JOIN dbo.Supplier s ON s.SupplierId = sm.SupplierId
+  LEFT JOIN dbo.Marketer m ON m.MarketerId = s.MarketerId
+  LEFT JOIN dbo.SubVariety sv ON sv.SubVarietyId = pl.SubVarietyId
+  LEFT JOIN dbo.PackrunQCLot q ON q.PackrunQCLotId = pk.PackrunQcLotId;
+GO

@@ -203,11 +203,11 @@ Public Class DorleZaConstants
     ''' values and a "TTnn_" member is nn; for the other members no code states the stored id, so they are numbered
     ''' from 100 and members spelt alike (Dispatch/Despatch, with or without "_") share one value. CreatePallet and
     ''' CreatePacks, which Pallet.CreateNewPallet and Pack's receipting use, are the NewPallet and NewPack that
-    ''' TransactionManager.Process handles.
+    ''' TransactionManager.Process handles; so is Add_Pack, which Pack.CreatePacks and CopyPack use.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
-        Add_Pack = 101
+        Add_Pack = NewPack
         AddToReworkRun = 102
         AdjustmentPackagingRunPackagingMaterial = 103
         AdjustmentSalesMaterial = 104

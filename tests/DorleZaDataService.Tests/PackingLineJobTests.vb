@@ -49,4 +49,35 @@ Partial Public Class HostedServiceTests
         Assert.ThrowsAny(Of ServiceModel.FaultException)(Sub() _host.Service.WastePack(runId, "NOPACK1"))
     End Sub
 
+    <Fact>
+    Public Sub LabelPrintingMakesThePacksOfAPrintJobAndRefusesAnUnknownStation()
+        Dim job As PackJob = NewPackJob()
+        Dim area As New PrintingStationArea(_host.App.SysArgs) With {.PrintingStationAreaName = "Outlet 1", .PrinterId = -1}
+        HostedServiceFixture.Succeeded(area.SaveRecord())
+        Dim errMsg As String = ""
+        Assert.True(_host.Service.RequestPrintJob(CInt(area.ID), CInt(job.ID), 1, errMsg, 2, 0D), errMsg)
+        Dim packs = New Pack(_host.App.SysArgs).ListAsPacks(New Pack.FilterArguments With {.PackJobId = CInt(job.ID)})
+        Assert.Equal(2, packs.Count)
+        Assert.All(packs, Sub(p) Assert.Equal(job.ProductId, p.ProductId))
+        Assert.False(_host.Service.RequestPrintJob(999999, CInt(job.ID), 1, errMsg, 1, 0D))
+        Assert.NotEmpty(errMsg)
+    End Sub
+
+    ''' <summary>A pack job on a packrun of the facility, packing a product.</summary>
+    Private Function NewPackJob() As PackJob
+        Dim args = _host.App.SysArgs
+        Dim group As New ProductGroup(args) With {.ProductGroupCode = $"G{Guid.NewGuid().ToString("N").Substring(0, 6)}", .DescriptionField = "Apples"}
+        HostedServiceFixture.Succeeded(group.SaveRecord())
+        Dim product As New Product(args) With {.ProductCode = group.ProductGroupCode, .ProductDescription = "Apples 18kg", .Weight = 18D,
+            .FruitPerPack = 1, .ProductGroupId = CInt(group.ID), .OrderUnitTypeId = 2}
+        HostedServiceFixture.Succeeded(product.SaveRecord())
+        Dim payRun As New PaymentRun(args) With {.PaymentRunNumber = $"PR{product.ID}"}
+        HostedServiceFixture.Succeeded(payRun.SaveRecord())
+        Dim run As New Packrun(args) With {.FacilityId = _host.FacilityId, .PaymentRunId = CInt(payRun.ID)}
+        HostedServiceFixture.Succeeded(run.SaveRecord())
+        Dim job As New PackJob(args) With {.PackrunId = CInt(run.ID), .ProductId = CInt(product.ID), .PackedOnDate = Today, .BestBeforeDate = Today.AddDays(30), .DisplayUntilDate = Today.AddDays(30)}
+        HostedServiceFixture.Succeeded(job.SaveRecord())
+        Return job
+    End Function
+
 End Class

@@ -212,10 +212,11 @@ Public Class DorleZaConstants
     ''' packs ReinstatePackHelper hands over for bulk insert, are the BulkInsertTransactionRecords that does it;
     ''' ReturnInwardsPallet and ReturnInwardsPack, StockReturnHelper's returned pallets and packs, are the
     ''' ReturnInwardsPalletTransaction and ReturnInwardsPackTransaction that return them.
+    ''' Add_Pack, which Pack.CreatePacks and CopyPack use, is NewPack too.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
-        Add_Pack = 101
+        Add_Pack = NewPack
         AddToReworkRun = 102
         AdjustmentPackagingRunPackagingMaterial = 103
         AdjustmentSalesMaterial = 104

@@ -5085,3 +5085,103 @@ FROM [dbo].[DespatchProductSummary] AS S INNER JOIN [dbo].[Product] AS P ON S.Pr
   LEFT OUTER JOIN [dbo].[Planting] AS PL ON B.PlantingId = PL.PlantingId
   LEFT OUTER JOIN [dbo].[SupplierModule] AS M ON PL.SupplierModuleId = M.SupplierModuleId
 GO
+-- issue 20 / 016 documents (ReportHelper's consignment note and delivery docket, through
+-- ReportDataFactory.GetDeliveryDocketDataSource, which sums and groups it): one row a despatched pack, with its
+-- pallet, product, order, customer, delivery address, source facility and grower; Quantity 1, Kgs, net and payload
+-- weight the pack's weight (the data source adds the pallet's tare); figures no table holds (price per kg, gross
+-- weight, days to destination, class, tiered product) NULL.
+CREATE VIEW [dbo].[vw_DeliveryDocket] AS
+SELECT D.DespatchID, D.DespatchRef, D.DespatchDate, D.EstimatedArrivalDate, D.PalletSpaces, D.ChepDocketNumber, D.Docket2,
+  D.Docket3, O.OrderID, O.OrderTypeID, O.OrderNumber, O.PONumber, F.FacilityCode AS SourceFacilityCode,
+  F.FacilityDescription AS SourceFacilityDescription, C.CustomerCode AS DestinationCode,
+  C.CustomerDescription AS DestinationDescription, DA.StreetNumber AS DestinationStreetNo, DA.StreetRoad AS DestinationRoad,
+  DA.Suburb AS DestinationSuburb, DA.CityTown AS DestinationTown, DA.Region AS DestinationRegion,
+  DA.PostalCode AS DestinationPostCode, DA.Country AS DestinationCountry, PA.PalletNumber, CPD.CustomerProductNumber,
+  CPD.CustomerProductDescription, 1 AS Quantity, T.TransportCompanyCode, T.TransportCompanyDescription, CG.VendorNumber,
+  V.VarietyCode, V.VarietyDescription, PT.PalletTypeDescription, PT.PalletTypeCode, FA.StreetNumber AS SourceStreetNo,
+  FA.StreetRoad AS SourceRoad, FA.Suburb AS SourceSuburb, FA.CityTown AS SourceTown, FA.Region AS SourceRegion,
+  FA.PostalCode AS SourcePostCode, FA.Country AS SourceCountry, PR.PackTypeId, PK.PackTypeCode, PK.PackTypeDescription,
+  PR.ProductSizeId, PS.ProductSizeCode, PS.ProductSizeDescription, PR.HandlingUnitId, H.HandlingUnitDescription,
+  PR.FruitPerPack, PR.GradeId, G.GradeDescription, O.MarketerId, M.UseDetailsForDespatchDocuments, D.CustomerPackingNumber,
+  D.Truck, D.Driver, B.BrandCode, PR.LabelProductText, B.BrandDescription, PRN.Instructions, F.ReportAddress,
+  P.Weight AS Kgs, CAST(NULL AS DECIMAL(18,4)) AS PricePerKg, M.MarketerDescription, M.MarketerAddress,
+  ISNULL(H.CountUnitsAtPalletLevel, 0) AS CountUnitsAtPalletLevel, PR.Weight, OL.PricePerUnit, DA.GardeLinAddress, PR.OrderUnitTypeID AS OrderUnitTypeId,
+  D.PrimaryDespatch, O.CustomOrderNumber, P.Weight AS NettWeight, CAST(NULL AS DECIMAL(18,4)) AS GrossWeight,
+  P.Weight AS PayeLoadWeight, ISNULL(PT.TareWeight, 0) AS PalletTareWeight, T.AccountNumber, PD.ProduceCode,
+  PD.ProduceDescription, PT.IsBinPalletType AS IsBin, MK.MarketCode, MK.MarketDescription,
+  CAST(NULL AS INT) AS DaysToDestination, D.GrossWeight AS ContainerGrossWeight, D.ContainerTareWeight, D.BookingRefNo,
+  O.DeliveryDocketNumber, C.CustomerDescription, PL.PlantingCode, D.TempRecorder1, D.TempRecorder2, D.ContainerNumber,
+  D.SealNumber, SC.ShippingCompanyName, ST.ShipmentTypeDescription, VS.VesselDescription, O.Voyage,
+  DP.PortDescription AS DestinationPortDescription, LP.PortDescription AS LoadPortDescription,
+  GR.SupplierDescription AS Grower, PR.TCE AS TCEs, SV.SubVarietyCode, CAST(NULL AS NVARCHAR(50)) AS Class,
+  H.HandlingUnitCode, CAST(NULL AS NVARCHAR(100)) AS TieredProductDescription, CAST(NULL AS NVARCHAR(50)) AS TieredProductCode,
+  OL.Quantity AS OrderedQuantity, O.PaymentTerms, TR.TraderCode, TR.TraderDescription, D.BillofLadingComments,
+  D.TransportTemp, D.FreightCustomerNumber, D.DeliveryNote, FC.FreightChargeCode, OU.OrderUnitTypeCode,
+  SU.SupplierDescription
+FROM [dbo].[DespatchPack] AS DPK INNER JOIN [dbo].[Despatch] AS D ON DPK.DespatchId = D.DespatchID
+  INNER JOIN [dbo].[Pack] AS P ON DPK.PackId = P.PackID
+  INNER JOIN [dbo].[Pallet] AS PA ON P.PalletID = PA.PalletId
+  INNER JOIN [dbo].[Product] AS PR ON P.ProductID = PR.ProductId
+  LEFT OUTER JOIN [dbo].[PalletType] AS PT ON PA.PalletTypeId = PT.PalletTypeID
+  LEFT OUTER JOIN [dbo].[PackType] AS PK ON PR.PackTypeId = PK.PackTypeId
+  LEFT OUTER JOIN [dbo].[ProductSize] AS PS ON PR.ProductSizeId = PS.ProductSizeId
+  LEFT OUTER JOIN [dbo].[HandlingUnit] AS H ON PR.HandlingUnitId = H.HandlingUnitId
+  LEFT OUTER JOIN [dbo].[Grade] AS G ON PR.GradeId = G.GradeId
+  LEFT OUTER JOIN [dbo].[Variety] AS V ON PR.VarietyId = V.VarietyId
+  LEFT OUTER JOIN [dbo].[Produce] AS PD ON PR.ProduceId = PD.ProduceId
+  LEFT OUTER JOIN [dbo].[Brand] AS B ON PR.BrandID = B.BrandId
+  LEFT OUTER JOIN [dbo].[OrderUnitType] AS OU ON PR.OrderUnitTypeID = OU.OrderUnitTypeID
+  LEFT OUTER JOIN [dbo].[PackJob] AS PJ ON P.PackJobID = PJ.PackJobID
+  LEFT OUTER JOIN [dbo].[Packrun] AS PRN ON PJ.PackrunID = PRN.PackrunId
+  LEFT OUTER JOIN [dbo].[OrderLine] AS OL ON DPK.DispatchedOrderLineId = OL.OrderLineID
+  LEFT OUTER JOIN [dbo].[Order] AS O ON D.OrderID = O.OrderID
+  LEFT OUTER JOIN [dbo].[Customer] AS C ON O.CustomerID = C.CustomerID
+  LEFT OUTER JOIN [dbo].[CustomerGroup] AS CG ON C.CustomerGroupID = CG.CustomerGroupID
+  LEFT OUTER JOIN [dbo].[CustomerGroupProductDefinition] AS CPD ON CPD.CustomerGroupId = C.CustomerGroupID AND CPD.ProductId = PR.ProductId
+  LEFT OUTER JOIN [dbo].[EntityAddress] AS DA ON D.EntityAddressID = DA.EntityAddressId
+  LEFT OUTER JOIN [dbo].[Facility] AS F ON D.SourceFacilityId = F.FacilityId
+  LEFT OUTER JOIN [dbo].[EntityAddress] AS FA ON F.EntityId = FA.EntityId
+  LEFT OUTER JOIN [dbo].[Marketer] AS M ON O.MarketerId = M.MarketerId
+  LEFT OUTER JOIN [dbo].[TransportCompany] AS T ON D.LocalTransportCompanyID = T.TransportCompanyId
+  LEFT OUTER JOIN [dbo].[Market] AS MK ON O.MarketId = MK.MarketId
+  LEFT OUTER JOIN [dbo].[ShippingCompany] AS SC ON O.ShippingCompanyId = SC.ShippingCompanyId
+  LEFT OUTER JOIN [dbo].[ShipmentType] AS ST ON O.ShipmentTypeId = ST.ShipmentTypeId
+  LEFT OUTER JOIN [dbo].[Vessel] AS VS ON O.VesselId = VS.VesselId
+  LEFT OUTER JOIN [dbo].[Port] AS DP ON O.PortId = DP.PortId
+  LEFT OUTER JOIN [dbo].[Port] AS LP ON O.LoadPortId = LP.PortId
+  LEFT OUTER JOIN [dbo].[Trader] AS TR ON O.TraderId = TR.TraderId
+  LEFT OUTER JOIN [dbo].[FreightCharge] AS FC ON D.FreightChargeId = FC.FreightChargeId
+  LEFT OUTER JOIN [dbo].[Planting] AS PL ON P.PlantingID = PL.PlantingId
+  LEFT OUTER JOIN [dbo].[SubVariety] AS SV ON PL.SubVarietyId = SV.SubVarietyId
+  LEFT OUTER JOIN [dbo].[SupplierModule] AS SM ON PL.SupplierModuleId = SM.SupplierModuleId
+  LEFT OUTER JOIN [dbo].[Supplier] AS GR ON SM.SupplierId = GR.SupplierId
+  LEFT OUTER JOIN [dbo].[Supplier] AS SU ON D.SupplierID = SU.SupplierId
+GO
+-- issue 20 / 016 documents (ReportHelper's sales invoice for a despatch not yet exported): one row an order line
+-- despatched, with its despatch, order, customer, delivery address and source facility; the line's quantity, price
+-- and amount; the pallet count the despatch's pallet spaces.
+CREATE VIEW [dbo].[vw_DespatchInvoicePacks] AS
+SELECT D.DespatchID, D.DespatchRef, D.DespatchDate, D.EstimatedArrivalDate, D.PalletSpaces, O.OrderID, O.OrderTypeID,
+  O.OrderNumber, O.PONumber, F.FacilityCode AS SourceFacilityCode, F.FacilityDescription AS SourceFacilityDestination,
+  FA.StreetNumber AS SourceStreetNo, FA.StreetRoad AS SourceRoad, FA.Suburb AS SourceSuburb, FA.CityTown AS SourceCity,
+  FA.Country AS SourceCountry, FA.PostalCode AS SourcePostCode, C.CustomerCode AS DestinationCode,
+  C.CustomerDescription AS DestinationDescription, DA.StreetNumber AS DestinationStreetNo, DA.StreetRoad AS DestinationRoad,
+  DA.Suburb AS DestinationSuburb, DA.CityTown AS DestinationCity, DA.Country AS DestinationCountry,
+  DA.PostalCode AS DestinationPostCode, CPD.CustomerProductNumber, CPD.CustomerProductDescription,
+  OL.Quantity AS PackQuantity, OL.Quantity, OL.PricePerUnit AS UnitPrice, OL.Amount AS TotalPrice, CG.VendorNumber,
+  T.TransportCompanyCode, T.TransportCompanyDescription, CE.GstRegistrationNo, CG.CustomerGroupCode, O.PaymentTerms,
+  D.PalletSpaces AS PalletCount, D.ChepDocketNumber, D.GSTApplicable, PR.FruitPerPack,
+  PR.GSTApplicable AS GSTApplicableProduct, D.PrimaryDespatch, CU.CurrencyCode
+FROM [dbo].[OrderLine] AS OL INNER JOIN [dbo].[Despatch] AS D ON OL.DespatchId = D.DespatchID
+  INNER JOIN [dbo].[Order] AS O ON OL.OrderID = O.OrderID
+  INNER JOIN [dbo].[Product] AS PR ON OL.ProductID = PR.ProductId
+  LEFT OUTER JOIN [dbo].[Customer] AS C ON O.CustomerID = C.CustomerID
+  LEFT OUTER JOIN [dbo].[Entity] AS CE ON C.EntityID = CE.EntityId
+  LEFT OUTER JOIN [dbo].[CustomerGroup] AS CG ON C.CustomerGroupID = CG.CustomerGroupID
+  LEFT OUTER JOIN [dbo].[CustomerGroupProductDefinition] AS CPD ON CPD.CustomerGroupId = C.CustomerGroupID AND CPD.ProductId = PR.ProductId
+  LEFT OUTER JOIN [dbo].[EntityAddress] AS DA ON D.EntityAddressID = DA.EntityAddressId
+  LEFT OUTER JOIN [dbo].[Facility] AS F ON D.SourceFacilityId = F.FacilityId
+  LEFT OUTER JOIN [dbo].[EntityAddress] AS FA ON F.EntityId = FA.EntityId
+  LEFT OUTER JOIN [dbo].[TransportCompany] AS T ON D.LocalTransportCompanyID = T.TransportCompanyId
+  LEFT OUTER JOIN [dbo].[Currency] AS CU ON O.CurrencyId = CU.CurrencyId
+GO

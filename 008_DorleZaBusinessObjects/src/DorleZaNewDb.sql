@@ -5171,7 +5171,8 @@ SELECT D.DespatchID, D.DespatchRef, D.DespatchDate, D.EstimatedArrivalDate, D.Pa
   OL.Quantity AS PackQuantity, OL.Quantity, OL.PricePerUnit AS UnitPrice, OL.Amount AS TotalPrice, CG.VendorNumber,
   T.TransportCompanyCode, T.TransportCompanyDescription, CE.GstRegistrationNo, CG.CustomerGroupCode, O.PaymentTerms,
   D.PalletSpaces AS PalletCount, D.ChepDocketNumber, D.GSTApplicable, PR.FruitPerPack,
-  PR.GSTApplicable AS GSTApplicableProduct, D.PrimaryDespatch, CU.CurrencyCode
+  PR.GSTApplicable AS GSTApplicableProduct, D.PrimaryDespatch, CU.CurrencyCode, OL.OrderUnitTypeID, PR.ProduceId,
+  D.TransportCost
 FROM [dbo].[OrderLine] AS OL INNER JOIN [dbo].[Despatch] AS D ON OL.DespatchId = D.DespatchID
   INNER JOIN [dbo].[Order] AS O ON OL.OrderID = O.OrderID
   INNER JOIN [dbo].[Product] AS PR ON OL.ProductID = PR.ProductId

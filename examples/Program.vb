@@ -12,6 +12,11 @@ Public Module Program
         {"gardelin-connect", AddressOf WebApi.GardeLinConnect},
         {"gardelin-put", AddressOf WebApi.GardeLinPut},
         {"gardelin-masterdata-import", AddressOf WebApi.GardeLinMasterDataImport},
+        {"gardelin-inventory-import", AddressOf WebApi.GardeLinInventoryImport},
+        {"gardelin-dispatch-import", AddressOf WebApi.GardeLinDispatchImport},
+        {"gardelin-soh-export", AddressOf WebApi.GardeLinSohExport},
+        {"gardelin-dispatch-export", AddressOf WebApi.GardeLinDispatchExport},
+        {"gardelin-packsummary-export", AddressOf WebApi.GardeLinPackSummaryExport},
         {"freshplatform-connect", AddressOf WebApi.FreshPlatformConnect},
         {"packrun-rejects", AddressOf WebApi.PackrunRejects}
     }

@@ -140,6 +140,58 @@ Public Module WebApi
         Return 0
     End Function
 
+    ''' <summary>gardelin-soh-export: SohWebApiExport.ExportSohData, each connection's facilities' stock on hand to its API.</summary>
+    Public Function GardeLinSohExport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim export As New SohWebApiExport(sysArgs)
+        AddHandler export.MessageChanged, Sub(m) Console.WriteLine(m)
+        AddHandler export.ProgressChanged, Sub(p, m) Console.WriteLine(m)
+        Return Report(export.ExportSohData())
+    End Function
+
+    ''' <summary>gardelin-dispatch-export &lt;despatch id&gt;: DispatchWebApiExport.ExportDispatchData through the EXAMPLE connection.</summary>
+    Public Function GardeLinDispatchExport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Return Report(New DispatchWebApiExport(sysArgs).ExportDispatchData(CInt(args(0)), CInt(FindConnection(sysArgs).ID)))
+    End Function
+
+    ''' <summary>gardelin-packsummary-export: PackSummaryWebApiExport.ExportPackSummaries, the packrun summaries to each connection's API.</summary>
+    Public Function GardeLinPackSummaryExport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim export As New PackSummaryWebApiExport(sysArgs)
+        AddHandler export.MessageChanged, Sub(m) Console.WriteLine(m)
+        AddHandler export.ProgressChanged, Sub(p, m) Console.WriteLine(m)
+        Return Report(export.ExportPackSummaries())
+    End Function
+
+    ''' <summary>
+    ''' gardelin-inventory-import &lt;site&gt; &lt;facility&gt;: the transfer requests sent to the site, fetched from the API,
+    ''' into the facility's inventory (WebApiInventoryImporter.ProcessImport, keeping their pack numbers).
+    ''' </summary>
+    Public Function GardeLinInventoryImport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim errMsg As String = ""
+        Dim requests = WebApiRequestHandler.GetWebApiRequestsByFilter(NewHelper(sysArgs), args(0),
+            New WebApiRequestHandler.WebApiRequestQuery With {.Type = RequestType.Transfer, .Status = RequestStatus.SentToSite}, errMsg)
+        If requests Is Nothing Then Console.Error.WriteLine(errMsg) : Return 1
+        Console.WriteLine($"{requests.Count} transfer requests: {String.Join(" ", requests.Select(Function(r) r.Reference))}")
+        Dim importer As New WebApiInventoryImporter(sysArgs)
+        Return Report(importer.ProcessImport(requests, ExampleFacility(sysArgs, args(1)), False))
+    End Function
+
+    ''' <summary>
+    ''' gardelin-dispatch-import &lt;facility&gt; &lt;destination facility&gt;: the dispatches kept on the API (as a sending
+    ''' site's dispatch export posted them) received from the facility (WebApiDispatchJsonImporter.ProcessImport), the
+    ''' destination facility being the answer to its prompt for each container.
+    ''' </summary>
+    Public Function GardeLinDispatchImport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim helper = NewHelper(sysArgs)
+        Dim response = helper.AuthenticatedGet(helper.GetUri(WebApiCommunicationHelper.ApiOperations.Dispatches))
+        If Not response.IsSuccessStatusCode Then Console.Error.WriteLine(WebApiCommunicationHelper.GetResponseErrorMessage(response)) : Return 1
+        Dim dispatches = JsonSerialisationHelper.GetJsonObject(Of List(Of DispatchJson))(response)
+        Console.WriteLine($"{dispatches.Count} dispatches: {String.Join(" ", dispatches.Select(Function(d) d.DispatchNumber))}")
+        Dim importer As New WebApiDispatchJsonImporter(sysArgs)
+        AddHandler importer.MessageChanged, Sub(m) Console.WriteLine(m)
+        Dim destinationId = CInt(ExampleFacility(sysArgs, args(1)).ID)
+        Return Report(importer.ProcessImport(dispatches, ExampleFacility(sysArgs, args(0)), Function(container, defaultFacilityId) destinationId))
+    End Function
+
 #End Region
 
 #Region " Helpers "

@@ -3989,7 +3989,7 @@ CREATE TABLE [dbo].[ShiftType] (
 )
 GO
 CREATE TABLE [dbo].[Shipment] (
-  [ShipmentId] INT NOT NULL PRIMARY KEY, [ShipmentNumber] NVARCHAR(MAX) DEFAULT '',
+  [ShipmentId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ShipmentNumber] NVARCHAR(MAX) DEFAULT '',
   [ShipmentTypeId] INT DEFAULT -1, [ShippingCompanyId] INT DEFAULT -1, [VesselId] INT DEFAULT -1,
   [LoadPortId] INT DEFAULT -1, [DestinationPortId] INT DEFAULT -1, [BookingRefNo] NVARCHAR(MAX) DEFAULT '',
   [ContainerReleaseNo] NVARCHAR(MAX) DEFAULT '', [WaybillNumber] NVARCHAR(MAX) DEFAULT '',

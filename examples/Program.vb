@@ -12,7 +12,8 @@ Public Module Program
         {"picker-import", AddressOf ImportExamples.PickerImport},
         {"custom-file-import", AddressOf ImportExamples.CustomFileImport},
         {"receipt-import", AddressOf ImportExamples.ReceiptImport},
-        {"order-import", AddressOf ImportExamples.OrderImport}
+        {"order-import", AddressOf ImportExamples.OrderImport},
+        {"banking-export", AddressOf ExportExamples.BankingExport}
     }
 
     Public Function Main(ByVal args() As String) As Integer

@@ -5066,3 +5066,22 @@ GO
 INSERT INTO [dbo].[UnitOfMeasure] ([UnitOfMeasureId], [UnitOfMeasureCode], [UnitOfMeasureDescription]) VALUES
   (1, 'Kgs', 'Kgs'), (2, 'Unit', 'Unit'), (3, 'Bin', 'Bin'), (4, 'Tonnes', 'Tonnes');
 GO
+-- i20 banking export (BankingFileExportHelper.FetchPaymentLines, read by the ANZ, BNZ and ASB exports): each
+-- payment invoice line with its invoice, the grower (supplier) and the grower's bank account (Entity*, AccountName),
+-- and the pool's online banking code, whose account (Bank, Branch, AccountNo, Suffix, BankAccountName) pays it
+CREATE VIEW [dbo].[vw_ExportPaymentLines] AS
+SELECT pi.PaymentInvoiceId, pi.InvoiceDate, pil.Quantity, pil.Rate, pil.Total, pil.ProductId, pi.SupplierId, s.SupplierCode,
+  s.SupplierDescription, pp.PaymentPoolCode, pp.PaymentPoolDescription, obc.BankingCode, obc.OnlineBankingDescription,
+  obc.OriginatorName, obc.OriginatorPartyParticulars, obc.OriginatorPartyCode, obc.OriginatorPartyReference,
+  obc.OtherPartyParticulars, obc.OtherPartyCode, obc.OtherPartyReference, obc.OriginatorPartyParticularsEnumId,
+  obc.OriginatorPartyCodeEnumId, obc.OriginatorPartyReferenceEnumId, obc.OtherPartyParticularsEnumId,
+  obc.OtherPartyCodeEnumId, obc.OtherPartyReferenceEnumId, obc.Bank, obc.Branch, obc.AccountNo, obc.Suffix,
+  obc.AccountName AS BankAccountName, eba.Bank AS EntityBank, eba.Branch AS EntityBranch,
+  eba.AccountNo AS EntityAccountNo, eba.Suffix AS EntitySuffix, eba.AccountName
+FROM dbo.PaymentInvoiceLine pil
+  INNER JOIN dbo.PaymentInvoice pi ON pi.PaymentInvoiceId = pil.PaymentInvoiceId
+  INNER JOIN dbo.Supplier s ON s.SupplierId = pi.SupplierId
+  LEFT JOIN dbo.EntityBankAccount eba ON eba.EntityId = s.EntityId
+  LEFT JOIN dbo.PaymentPool pp ON pp.PaymentPoolId = pi.PaymentPoolId
+  LEFT JOIN dbo.OnlineBankingCode obc ON obc.OnlineBankingCodeId = pp.OnlineBankingCodeId;
+GO

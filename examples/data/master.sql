@@ -1,7 +1,9 @@
 -- The records that the example commands' files name, made by ExampleRecords.Master on a catalog that has no
 -- supplier SUP1: a supplier (SUP1) with its orchard (ORCH1); for each product code the receipt workbook and XML
 -- file carry, the product with its produce, variety, grade, size, handling unit and pallet type; the XML file's
--- carrier; the order file's customer (FRESHCO, its delivery address and its group's product number 123).
+-- carrier; the order file's customer (FRESHCO, its delivery address and its group's product number 123); for
+-- the banking export, SUP1's bank account and its payment invoice GP-1001 in pool POOL1, paid from the account
+-- of the pool's online banking code GROW.
 -- One statement per GO.
 INSERT INTO [dbo].[Entity] ([EntityCode], [EntityName], [EntityTypeId]) VALUES ('SUP1', 'Orchard Supplies Ltd', 1)
 GO
@@ -50,4 +52,23 @@ GO
 INSERT INTO [dbo].[CustomerGroupProductDefinition] ([ProductId], [CustomerGroupId], [CustomerProductNumber], [CustomerProductDescription])
 SELECT p.[ProductId], g.[CustomerGroupID], '123', 'Royal Gala 80s' FROM [dbo].[Product] p, [dbo].[CustomerGroup] g
 WHERE p.[ProductCode] = 'APL-80' AND g.[CustomerGroupCode] = 'BRAR'
+GO
+INSERT INTO [dbo].[EntityBankAccount] ([EntityId], [Bank], [Branch], [AccountNo], [Suffix], [AccountName])
+SELECT [EntityId], '02', '0456', '0654321', '001', 'Orchard Supplies Ltd' FROM [dbo].[Entity] WHERE [EntityCode] = 'SUP1'
+GO
+INSERT INTO [dbo].[OnlineBankingCode] ([BankingCode], [OnlineBankingDescription], [OriginatorName], [OriginatorPartyCode],
+  [OriginatorPartyReference], [OriginatorPartyParticulars], [OtherPartyCodeEnumId], [OtherPartyReferenceEnumId],
+  [OtherPartyParticularsEnumId], [Bank], [Branch], [AccountNo], [Suffix], [AccountName])
+VALUES ('GROW', 'Grower payments', 'Packhouse Ltd', 'GROWERPAY', 'DEC26', 'PACKHOUSE', 1, 5, 3, '01', '0123', '0123456', '00', 'Packhouse Ltd')
+GO
+INSERT INTO [dbo].[PaymentPool] ([PaymentPoolCode], [PaymentPoolDescription], [OnlineBankingCodeId])
+SELECT 'POOL1', 'Royal Gala export pool', [OnlineBankingCodeId] FROM [dbo].[OnlineBankingCode] WHERE [BankingCode] = 'GROW'
+GO
+INSERT INTO [dbo].[PaymentInvoice] ([PaymentPoolId], [SupplierId], [InvoiceNumber], [InvoiceDate])
+SELECT p.[PaymentPoolId], s.[SupplierId], 'GP-1001', '20261210' FROM [dbo].[PaymentPool] p, [dbo].[Supplier] s
+WHERE p.[PaymentPoolCode] = 'POOL1' AND s.[SupplierCode] = 'SUP1'
+GO
+INSERT INTO [dbo].[PaymentInvoiceLine] ([PaymentInvoiceId], [ProductId], [Quantity], [Rate], [Total])
+SELECT i.[PaymentInvoiceId], p.[ProductId], 100, 10, 1000 FROM [dbo].[PaymentInvoice] i, [dbo].[Product] p
+WHERE i.[InvoiceNumber] = 'GP-1001' AND p.[ProductCode] = 'APL-80'
 GO

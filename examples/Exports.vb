@@ -40,4 +40,75 @@ Public Module ExportExamples
         Return 0
     End Function
 
+    ''' <summary>
+    ''' payroll-export format folder season: the payroll file of the packs picked in a payroll season
+    ''' (PayrollExportFactory.GetPayrollExporter; 1 Montage, 2 Zambion) with PayrollSeasonId and
+    ''' PayrollExportFolder set as the payroll settings set them; the season comes from picker-import.
+    ''' </summary>
+    Public Function PayrollExport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim season As New PayrollSeason(sysArgs)
+        season.OpenRecordByPayrollSeasonCode(args(2)).ThrowIfError()
+        IO.Directory.CreateDirectory(args(1))
+        Registry.AppReg(sysArgs).PayrollSeasonId = CInt(season.ID)
+        Registry.AppReg(sysArgs).PayrollExportFolder = args(1)
+
+        Dim exporter = PayrollExportFactory.GetPayrollExporter(sysArgs, CType(CInt(args(0)), PayrollExportFormat.PayrollExportFormatIndex))
+        If TypeOf exporter Is ZambionExport Then
+            With CType(exporter, ZambionExport)
+                ._exportFolder = args(1)
+                ._startDate = season.PayrollSeasonStartDate
+                ._endDate = season.PayrollSeasonEndDate
+            End With
+        End If
+        Dim result As IMethodResult = exporter.ExportPayrollFile()
+        Console.WriteLine(If(result.IsSuccessful, "exported: " & String.Join(", ", IO.Directory.GetFiles(args(1))), result.ErrorMessage))
+        Return If(result.IsSuccessful, 0, 1)
+    End Function
+
+    ''' <summary>
+    ''' despatch-edi-export folder despatch: the EDI file of a despatch (by reference) in its customer group's
+    ''' EDI format (DespatchEdiExportFactory.FetchExporterInstance, ExportEdiFile), the format's export folder
+    ''' and the packhouse code set as the settings screens set them; despatch D-2001 of FRESHCO comes from
+    ''' master.sql.
+    ''' </summary>
+    Public Function DespatchEdiExport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        ExampleRecords.Master(sysArgs, "examples/data")
+        Dim despatch As New Despatch(sysArgs)
+        despatch.OpenRecordByFilterArguments(New Despatch.FilterArguments With {.DespatchRef = args(1)}).ThrowIfError()
+        Dim formatId As Integer = despatch.Order.Customer.CustomerGroup.EdiExportFormatId
+        Dim format As New EdiExportFormat(sysArgs)
+        format.OpenRecord(formatId).ThrowIfError()
+        format.ExportFolder = args(0)
+        format.SaveRecord().ThrowIfError()
+        Registry.AppReg(sysArgs).SmartFreshPackhouseCode = "PH1"
+        IO.Directory.CreateDirectory(args(0))
+
+        Dim result As IMethodResult = DespatchEdiExportFactory.FetchExporterInstance(sysArgs, formatId).ExportEdiFile(CInt(despatch.ID))
+        Console.WriteLine(If(result.IsSuccessful, "exported: " & String.Join(", ", IO.Directory.GetFiles(args(0))), result.ErrorMessage))
+        Return If(result.IsSuccessful, 0, 1)
+    End Function
+
+    ''' <summary>
+    ''' accounting-export folder invoice...: payment invoices (by number, as buyer-created tax invoices) in the
+    ''' accounting import layout (IAccountingExport.Export of the Xero export) into InvoiceExportFolder.
+    ''' </summary>
+    Public Function AccountingExport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        ExampleRecords.Master(sysArgs, "examples/data")
+        IO.Directory.CreateDirectory(args(0))
+        Registry.AppReg(sysArgs).InvoiceExportFolder = args(0)
+        Dim invoices As New DataTable()
+        invoices.Columns.Add("Id", GetType(Integer))
+        invoices.Columns.Add("TypeId", GetType(Integer))
+        For Each number In args.Skip(1)
+            Dim invoice As New PaymentInvoice(sysArgs)
+            invoice.OpenRecordByFilterArguments(New PaymentInvoice.FilterArguments With {.InvoiceNumber = number}).ThrowIfError()
+            invoices.Rows.Add(CInt(invoice.ID), Util.InvoiceType.BuyerCreatedTaxInvoice)
+        Next
+
+        Dim exporter As IAccountingExport = New XeroExport(sysArgs)
+        Dim result As IMethodResult = exporter.Export(invoices)
+        Console.WriteLine(If(result.IsSuccessful, "exported: " & String.Join(", ", IO.Directory.GetFiles(args(0))), result.ErrorMessage))
+        Return If(result.IsSuccessful, 0, 1)
+    End Function
+
 End Module

@@ -13,7 +13,10 @@ Public Module Program
         {"custom-file-import", AddressOf ImportExamples.CustomFileImport},
         {"receipt-import", AddressOf ImportExamples.ReceiptImport},
         {"order-import", AddressOf ImportExamples.OrderImport},
-        {"banking-export", AddressOf ExportExamples.BankingExport}
+        {"banking-export", AddressOf ExportExamples.BankingExport},
+        {"payroll-export", AddressOf ExportExamples.PayrollExport},
+        {"despatch-edi-export", AddressOf ExportExamples.DespatchEdiExport},
+        {"accounting-export", AddressOf ExportExamples.AccountingExport}
     }
 
     Public Function Main(ByVal args() As String) As Integer

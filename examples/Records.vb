@@ -11,7 +11,7 @@ Public Module ExampleRecords
         If New Supplier(sysArgs).OpenRecordBySupplierCode("SUP1").IsSuccessful Then Return
         Dim script As String = IO.File.ReadAllText(IO.Path.Combine(dataFolder, "master.sql"))
         For Each statement In Text.RegularExpressions.Regex.Split(script, "^GO\s*$", Text.RegularExpressions.RegexOptions.Multiline)
-            If statement.Contains("INSERT") Then sysArgs.Db.ExecuteNonQuery(sysArgs.Db.GetSqlStringCommand(statement))
+            If statement.Contains("INSERT") OrElse statement.Contains("UPDATE") Then sysArgs.Db.ExecuteNonQuery(sysArgs.Db.GetSqlStringCommand(statement))
         Next
     End Sub
 

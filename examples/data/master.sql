@@ -3,7 +3,8 @@
 -- file carry, the product with its produce, variety, grade, size, handling unit and pallet type; the XML file's
 -- carrier; the order file's customer (FRESHCO, its delivery address and its group's product number 123); for
 -- the banking export, SUP1's bank account and its payment invoice GP-1001 in pool POOL1, paid from the account
--- of the pool's online banking code GROW.
+-- of the pool's online banking code GROW; for the despatch EDI file, FRESHCO's group on the SmartFresh format (3)
+-- and its order SO-2001 with despatch D-2001.
 -- One statement per GO.
 INSERT INTO [dbo].[Entity] ([EntityCode], [EntityName], [EntityTypeId]) VALUES ('SUP1', 'Orchard Supplies Ltd', 1)
 GO
@@ -71,4 +72,13 @@ GO
 INSERT INTO [dbo].[PaymentInvoiceLine] ([PaymentInvoiceId], [ProductId], [Quantity], [Rate], [Total])
 SELECT i.[PaymentInvoiceId], p.[ProductId], 100, 10, 1000 FROM [dbo].[PaymentInvoice] i, [dbo].[Product] p
 WHERE i.[InvoiceNumber] = 'GP-1001' AND p.[ProductCode] = 'APL-80'
+GO
+UPDATE [dbo].[CustomerGroup] SET [EdiExportFormatId] = 3 WHERE [CustomerGroupCode] = 'BRAR'
+GO
+INSERT INTO [dbo].[Order] ([CustomerID], [OrderTypeID], [OrderNumber], [PONumber], [OrderDate], [RequiredDate])
+SELECT [CustomerID], 1, 'SO-2001', 'PO4400', '20261201', '20261205' FROM [dbo].[Customer] WHERE [CustomerCode] = 'FRESHCO'
+GO
+INSERT INTO [dbo].[Despatch] ([DespatchRef], [DespatchDate], [OrderID], [EntityAddressId])
+SELECT 'D-2001', '20261204', o.[OrderID], a.[EntityAddressId] FROM [dbo].[Order] o, [dbo].[EntityAddress] a
+WHERE o.[OrderNumber] = 'SO-2001' AND a.[Suburb] = 'Te Puke'
 GO

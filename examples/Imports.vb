@@ -120,13 +120,17 @@ Public Module ImportExamples
 
     ''' <summary>
     ''' order-import file customer: a Brarovan purchase order file into orders, despatches and order lines of a
-    ''' customer (OrderImportFactory.GetImporterInstance, ImportOrderFile), as the order screen imports it; the
-    ''' customer FRESHCO comes from master.sql. Prints the orders written.
+    ''' customer (OrderImportFactory.GetImporterInstance, ImportOrderFile), as the order screen imports it, with
+    ''' carrier FRT1 as the default transport company of the settings; the customer FRESHCO and the carrier come
+    ''' from master.sql. Prints the orders written.
     ''' </summary>
     Public Function OrderImport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
         ExampleRecords.Master(sysArgs, IO.Path.GetDirectoryName(args(0)))
         Dim customer As New Customer(sysArgs)
         customer.OpenRecordByCustomerCode(args(1)).ThrowIfError()
+        Dim carrier As New TransportCompany(sysArgs)
+        carrier.OpenRecordByTransportCompanyCode("FRT1").ThrowIfError()
+        Registry.AppReg(sysArgs).DefaultTransportCompany = CInt(carrier.ID)
 
         Dim importer As IOrderImport = OrderImportFactory.GetImporterInstance(sysArgs, OrderImportFormat.OrderImportFormatIndex.Brarovan)
         Dim orderIds As New List(Of Integer)

@@ -565,7 +565,9 @@ Public Class BrarovanOrderImport
                 .DeliveryNote = String.Empty
                 .SupplierId = -1
                 .Exported = False
-                .LocalTransportCompanyId = -1
+                ' A despatch must name an existing transport company, so the local one is the default
+                ' transport company of the settings, as a new despatch takes it.
+                .LocalTransportCompanyId = BusinessObjects.Registry.AppReg(_sysArgs).DefaultTransportCompany
                 .OutofTownTransportCompanyId = -1
                 .ChargeableFreight = False
                 .InvoiceEmailed = False

@@ -9,7 +9,7 @@ Imports Torvovia.Interfaces
 Imports Xunit
 
 ''' <summary>
-''' The picker file and custom file imports as the examples program calls them, on a new catalog of the SQL
+''' The picker file, custom file and order file imports as the examples program calls them, on a new catalog of the SQL
 ''' Server stand-in (127.0.0.1:1433) with the DorleZa tables installed once for the class.
 ''' </summary>
 Public Class ImportJobTests
@@ -94,6 +94,50 @@ Public Class ImportJobTests
         Assert.Equal("AX-101", AlternateNumber("880000101"))
         IO.File.Delete(csv)
         IO.File.Delete(xlsx)
+    End Sub
+
+    <Fact>
+    Public Sub ABrarovanOrderFileWritesTheOrderItsDespatchAndLinesOnceForTheCustomer()
+        For Each statement In {
+            "INSERT INTO [dbo].[CustomerGroup] ([CustomerGroupCode]) VALUES ('BRAR')",
+            "INSERT INTO [dbo].[Entity] ([EntityCode], [EntityName], [EntityTypeId]) VALUES ('FRESHCO', 'FreshCo', 2)",
+            "INSERT INTO [dbo].[Customer] ([EntityID], [CustomerGroupID], [CustomerCode]) SELECT e.[EntityId], g.[CustomerGroupID], 'FRESHCO' FROM [dbo].[Entity] e, [dbo].[CustomerGroup] g WHERE e.[EntityCode] = 'FRESHCO'",
+            "INSERT INTO [dbo].[EntityAddress] ([EntityId], [Suburb]) SELECT [EntityId], 'Te Puke' FROM [dbo].[Entity] WHERE [EntityCode] = 'FRESHCO'",
+            "INSERT INTO [dbo].[Product] ([ProductCode]) VALUES ('APL-80')",
+            "INSERT INTO [dbo].[CustomerGroupProductDefinition] ([ProductId], [CustomerGroupId], [CustomerProductNumber]) SELECT p.[ProductId], g.[CustomerGroupID], '123' FROM [dbo].[Product] p, [dbo].[CustomerGroup] g",
+            "INSERT INTO [dbo].[TransportCompany] ([TransportCompanyCode]) VALUES ('FRT1')"}
+            _sysArgs.Db.ExecuteNonQuery(_sysArgs.Db.GetSqlStringCommand(statement))
+        Next
+        Dim customer As New Customer(_sysArgs)
+        customer.OpenRecordByCustomerCode("FRESHCO").ThrowIfError()
+        Dim carrier As New TransportCompany(_sysArgs)
+        carrier.OpenRecordByTransportCompanyCode("FRT1").ThrowIfError()
+        Registry.AppReg(_sysArgs).DefaultTransportCompany = CInt(carrier.ID)
+        Dim file = Path.GetTempFileName()
+        IO.File.WriteAllText(file, String.Join(vbCrLf, {"Brarovan Markets", "Deliver To,FreshCo DC,12 Jellicoe Street,Te Puke", "START OF PURCHASE ORDER",
+            "Order Number:,PO4501", "Order Version:,2", "Order Status:,New Order", "Order Date:,2026-12-14", "Delivery Date:,2026-12-18",
+            "*,Order Details", "Type,Item,Description,Unit,Quantity,Price,Amount", ",>00123,Royal Gala,TRAY,40,21.50,860.00", "*** END OF PURCHASE ORDER", ""}))
+
+        Dim importer = OrderImportFactory.GetImporterInstance(_sysArgs, OrderImportFormat.OrderImportFormatIndex.Brarovan)
+        Dim orderIds As New List(Of Integer)
+        Dim result = importer.ImportOrderFile(file, CInt(customer.ID), orderIds)
+
+        Assert.True(result.IsSuccessful, result.ErrorMessage)
+        Dim order As New Order(_sysArgs)
+        order.OpenRecord(Assert.Single(orderIds)).ThrowIfError()
+        ' A new order takes the next order number and starts at version 1, whatever version the file gives.
+        Assert.Equal({"PO4501", "1", "2026-12-18"}, {order.PoNumber, CStr(order.VersionNo), order.RequiredDate.ToString("yyyy-MM-dd")})
+        Dim line = Assert.Single(order.OrderLines)
+        Assert.Equal("APL-80 40 21.50", $"{line.Product.ProductCode} {line.Quantity:0} {line.PricePerUnit:0.00}")
+        Dim despatch As New Despatch(_sysArgs)
+        despatch.OpenRecordByFilterArguments(New Despatch.FilterArguments With {.OrderId = CInt(order.ID)}).ThrowIfError()
+        Assert.Equal(CInt(carrier.ID), despatch.LocalTransportCompanyId)
+
+        ' The same purchase order a second time is refused and writes nothing.
+        result = importer.ImportOrderFile(file, CInt(customer.ID), New List(Of Integer))
+        Assert.False(result.IsSuccessful)
+        Assert.Contains("PO Number PO4501 has already been imported", result.ErrorMessage)
+        IO.File.Delete(file)
     End Sub
 
     ''' <summary>As the example does it: the importer of the format's import method, given the format and the file.</summary>

@@ -37,7 +37,11 @@ Public Module Program
         {"freshplatform-connect", AddressOf WebApi.FreshPlatformConnect},
         {"packrun-rejects", AddressOf WebApi.PackrunRejects},
         {"po-download", AddressOf SftpExamples.PurchaseOrderDownload},
-        {"b2be-upload", AddressOf SftpExamples.B2beUpload}
+        {"b2be-upload", AddressOf SftpExamples.B2beUpload},
+        {"banking-export", AddressOf ExportExamples.BankingExport},
+        {"payroll-export", AddressOf ExportExamples.PayrollExport},
+        {"despatch-edi-export", AddressOf ExportExamples.DespatchEdiExport},
+        {"accounting-export", AddressOf ExportExamples.AccountingExport}
     }
 
     Public Function Main(ByVal args() As String) As Integer

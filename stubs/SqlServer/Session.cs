@@ -123,7 +123,9 @@ namespace SqlServerStandIn
                 _my = new MySqlConnection(Program.MariaDb);
                 _my.Open();
                 // NO_AUTO_VALUE_ON_ZERO: an explicit 0 into an identity column is kept, as SQL Server keeps it (lookup rows keyed 0).
+                // READ COMMITTED, SQL Server's default: a statement sees what others committed since (MariaDB's REPEATABLE READ kept a transaction's first snapshot).
                 Exec("SET SESSION sql_mode='MSSQL,NO_BACKSLASH_ESCAPES,STRICT_TRANS_TABLES,NO_ENGINE_SUBSTITUTION,NO_AUTO_VALUE_ON_ZERO', SESSION autocommit=1");
+                Exec("SET SESSION TRANSACTION ISOLATION LEVEL READ COMMITTED");
                 EnsureCatalog(catalog);
                 UseCatalog(catalog);
             }

@@ -181,6 +181,7 @@ namespace SqlServerStandIn
             var known = Schemas();
             if (p.Count == 2 && known.Contains(p[0])) return Q(Db(_catalog, p[0])) + "." + q(p[1]);
             if (p.Count == 3 && p[0] != "" && known.Contains(p[0])) return Q(Db(_catalog, p[0])) + "." + q(p[1]) + "." + q(p[2]);
+            if (p.Count == 3 && p[0] == "" && !known.Contains(p[1])) return Q(p[1]) + "." + q(p[2]);   // .T.Col: a column with its schema left out
             if (p.Count == 3) return Q(Db(p[0] == "" ? _catalog : p[0], p[1])) + "." + q(p[2]);
             if (p.Count == 4) return Q(Db(p[0] == "" ? _catalog : p[0], p[1])) + "." + q(p[2]) + "." + q(p[3]);
             if (p.Count > 3) throw new SqlError(117, "The name '" + string.Join(".", p) + "' contains more than the maximum number of prefixes.");

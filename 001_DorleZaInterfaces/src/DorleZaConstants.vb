@@ -203,7 +203,8 @@ Public Class DorleZaConstants
     ''' values and a "TTnn_" member is nn; for the other members no code states the stored id, so they are numbered
     ''' from 100 and members spelt alike (Dispatch/Despatch, with or without "_") share one value. CreatePallet and
     ''' CreatePacks, which Pallet.CreateNewPallet and Pack's receipting use, are the NewPallet and NewPack that
-    ''' TransactionManager.Process handles.
+    ''' TransactionManager.Process handles; Locate, which Pallet.ApplyPalletLocation uses, is its LocatePallet; NewPallet
+    ''' is TransType's PalletCreation, whose details the pallet enquiry (TransHeader.GetOutwardsTransDetailsDatasource) reads.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -321,7 +322,7 @@ Public Class DorleZaConstants
         IssuePallet = 206
         LinePickTransfer = 207
         LoadTruck = 208
-        Locate = 209
+        Locate = LocatePallet
         LocatePallet = 37
         ManuallyReceiptPalletsAtReceiptOrHub = 210
         MarketAdjustment = 211
@@ -339,7 +340,7 @@ Public Class DorleZaConstants
         NewDebitNote = 223
         NewPack = 224
         NewPackaging = 225
-        NewPallet = 226
+        NewPallet = PalletCreation
         NewReceipt = 227
         NewSupplyPack = 228
         NewSupplyPackaging = 229

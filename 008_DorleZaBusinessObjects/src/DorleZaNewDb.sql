@@ -5066,3 +5066,118 @@ GO
 INSERT INTO [dbo].[UnitOfMeasure] ([UnitOfMeasureId], [UnitOfMeasureCode], [UnitOfMeasureDescription]) VALUES
   (1, 'Kgs', 'Kgs'), (2, 'Unit', 'Unit'), (3, 'Bin', 'Bin'), (4, 'Tonnes', 'Tonnes');
 GO
+-- issue 19 / pallet enquiry (the data service's GetPalletDetail: vw_PalletPacks.GetPalletLinesDataSource, Pallet.GetPalletPacks): a pallet's packs
+CREATE VIEW [dbo].[vw_PalletPacks] AS
+SELECT Pack.PackID, Pack.PackNumber, Pack.PackedOnDate, Pack.BestBeforeDate, Product.ProductCode AS Product, Pack.PalletID,
+  Produce.ProduceImage, ProductSize.ProductSizeCode, HandlingUnit.HandlingUnitCode, Product.InwardsProduct, Pack.Weight,
+  Batch.BatchCode, Pack.ProductID AS ProductId, [Order].OrderNumber, Pack.DisplayUntilDate, Pallet.PalletNumber, Packrun.PackrunCode,
+  Product.ProductDescription, Planting.PlantingCode, Supplier.SupplierCode, Product.ReportingUnitID, PackrunQCLot.LotNumber,
+  Product.FruitPerPack, HandlingUnit.FillByWeight, Pack.TempPalletId, SupplierModule.SupplierModuleDescription, Pack.HarvestDate,
+  Marketer.MarketerCode, SubVariety.SubVarietyCode, Product.ProductCode, Grade.GradeCode, Brand.BrandCode, Pack.FairTrade,
+  Supplier.SupplierDescription
+FROM [dbo].[Pack]
+  LEFT JOIN [dbo].[Pallet] ON Pack.PalletID = Pallet.PalletId
+  LEFT JOIN [dbo].[Product] ON Pack.ProductID = Product.ProductId
+  LEFT JOIN [dbo].[Grade] ON Product.GradeId = Grade.GradeId
+  LEFT JOIN [dbo].[Brand] ON Product.BrandID = Brand.BrandId
+  LEFT JOIN [dbo].[Produce] ON Product.ProduceId = Produce.ProduceId
+  LEFT JOIN [dbo].[ProductSize] ON Product.ProductSizeId = ProductSize.ProductSizeId
+  LEFT JOIN [dbo].[HandlingUnit] ON Product.HandlingUnitId = HandlingUnit.HandlingUnitId
+  LEFT JOIN [dbo].[Batch] ON Pack.BatchId = Batch.BatchId
+  LEFT JOIN [dbo].[OrderLine] ON Pack.PackedOrderLineID = OrderLine.OrderLineID
+  LEFT JOIN [dbo].[Order] ON OrderLine.OrderID = [Order].OrderID
+  LEFT JOIN [dbo].[PackJob] ON Pack.PackJobID = PackJob.PackJobID
+  LEFT JOIN [dbo].[Packrun] ON PackJob.PackrunID = Packrun.PackrunId
+  LEFT JOIN [dbo].[Planting] ON Pack.PlantingID = Planting.PlantingId
+  LEFT JOIN [dbo].[SubVariety] ON Planting.SubVarietyId = SubVariety.SubVarietyId
+  LEFT JOIN [dbo].[SupplierModule] ON Planting.SupplierModuleId = SupplierModule.SupplierModuleId
+  LEFT JOIN [dbo].[Supplier] ON SupplierModule.SupplierId = Supplier.SupplierId
+  LEFT JOIN [dbo].[Marketer] ON Supplier.MarketerId = Marketer.MarketerId
+  LEFT JOIN [dbo].[PackrunQCLot] ON Pack.PackrunQcLotId = PackrunQCLot.PackrunQCLotId;
+GO
+-- issue 19 / truck loads (the data service's GetTruckLoadsForCompany and CreateNewTruckLoad): truck loads with their driver and transport company
+CREATE VIEW [dbo].[vw_TruckLoadDrivers] AS
+SELECT TruckLoad.TruckLoadNumber, Driver.DriverName, TruckLoad.TruckLoadDate, TruckLoad.TransportCompanyId, TruckLoad.TruckLoadId,
+  TransportCompany.TransportCompanyDescription, TruckLoad.DriverId, TruckLoad.FacilityId
+FROM [dbo].[TruckLoad]
+  LEFT JOIN [dbo].[Driver] ON TruckLoad.DriverId = Driver.DriverId
+  LEFT JOIN [dbo].[TransportCompany] ON TruckLoad.TransportCompanyId = TransportCompany.TransportCompanyId;
+GO
+-- issue 19 / despatch (the data service's GetDespatches): despatches with their order, customer and facilities
+CREATE VIEW [dbo].[vw_DespatchList] AS
+SELECT Despatch.DespatchID, Despatch.DespatchRef, Despatch.DespatchDate, Customer.CustomerDescription AS Customer,
+  Facility.FacilityDescription AS Facility, SourceFacility.FacilityDescription AS SourceFacility, Despatch.OrderID, [Order].OrderNumber,
+  Despatch.DeletedDate, [Order].OrderTypeID, CustomerGroup.RequiresSSCCPalletCard, Despatch.Exported, Despatch.LoadingComplete,
+  Despatch.SourceFacilityId, EntityAddress.CareOf, Despatch.EstimatedArrivalDate, [Order].PONumber
+FROM [dbo].[Despatch]
+  LEFT JOIN [dbo].[Order] ON Despatch.OrderID = [Order].OrderID
+  LEFT JOIN [dbo].[Customer] ON [Order].CustomerID = Customer.CustomerID
+  LEFT JOIN [dbo].[CustomerGroup] ON Customer.CustomerGroupID = CustomerGroup.CustomerGroupId
+  LEFT JOIN [dbo].[Facility] ON [Order].FacilityId = Facility.FacilityId
+  LEFT JOIN [dbo].[Facility] AS SourceFacility ON Despatch.SourceFacilityId = SourceFacility.FacilityId
+  LEFT JOIN [dbo].[EntityAddress] ON Despatch.EntityAddressID = EntityAddress.EntityAddressId;
+GO
+-- issue 19 / pallet enquiry (the data service's GetPalletDetail: TransHeader.GetTransHeaderListForOriginalPalletEnquiry and GetTransHeaderListForOutwards): the transactions of pallets and of packs
+CREATE VIEW [dbo].[vw_TransactionHeadersOutwards] AS
+SELECT TransType.TransTypeCode, NULL AS PackID, TransPallet.PalletID, TransHeader.Reference, TransHeader.ComputerName, TransHeader.SoftwareVersion,
+  AppUser.AppUserName, TransHeader.TransactionDate, TransHeader.TransHeaderId, TransHeader.TransTypeId, NULL AS PlantingID, NULL AS PackrunID,
+  NULL AS ProductID, NULL AS PackStatusID, TransPallet.DespatchID, NULL AS DespatchStatusID, TransPallet.OrderId AS OrderID, NULL AS ProduceId,
+  TransPallet.PalletStatusID, TransPallet.PalletTypeID
+FROM [dbo].[TransHeader]
+  INNER JOIN [dbo].[TransPallet] ON TransPallet.TransHeaderID = TransHeader.TransHeaderId
+  LEFT JOIN [dbo].[TransType] ON TransHeader.TransTypeId = TransType.TransTypeId
+  LEFT JOIN [Core].[AppUser] ON TransHeader.AppUserId = AppUser.AppUserId
+UNION
+SELECT TransType.TransTypeCode, TransPack.PackID, NULL AS PalletID, TransHeader.Reference, TransHeader.ComputerName, TransHeader.SoftwareVersion,
+  AppUser.AppUserName, TransHeader.TransactionDate, TransHeader.TransHeaderId, TransHeader.TransTypeId, TransPack.PlantingID, TransPack.PackrunID,
+  TransPack.ProductID, TransPack.PackStatusID, TransPack.DespatchID, TransPack.DespatchStatusID, TransPack.OrderID, Product.ProduceId,
+  NULL AS PalletStatusID, NULL AS PalletTypeID
+FROM [dbo].[TransHeader]
+  INNER JOIN [dbo].[TransPack] ON TransPack.TransHeaderID = TransHeader.TransHeaderId
+  LEFT JOIN [dbo].[Product] ON TransPack.ProductID = Product.ProductId
+  LEFT JOIN [dbo].[TransType] ON TransHeader.TransTypeId = TransType.TransTypeId
+  LEFT JOIN [Core].[AppUser] ON TransHeader.AppUserId = AppUser.AppUserId;
+GO
+-- issue 19 / pallet enquiry (the data service's GetPalletDetail: PalletToPalletIndicator.GetPalletIndicatorsForPallet): the indicators set on pallets
+CREATE VIEW [dbo].[vw_PalletIndicators] AS
+SELECT Pallet.PalletId, Pallet.PalletNumber, PalletIndicator.PalletIndicatorId, PalletIndicator.PalletIndicatorCode, PalletIndicator.PalletIndicatorDescription,
+  PalletIndicatorType.PalletIndicatorTypeId, PalletIndicatorType.PalletIndicatorTypeCode, PalletIndicatorType.PalletIndicatorTypeDescription,
+  Pallet.FacilityId, Facility.FacilityCode, Facility.FacilityDescription, Pallet.PalletStatusId AS PalletStatusID, PalletStatus.PalletStatusDescription,
+  Pallet.PalletTypeId AS PalletTypeID, PalletType.PalletTypeCode, PalletType.PalletTypeDescription, Pallet.ProductId, Product.ProductCode,
+  Product.ProductDescription, Product.VarietyId, Variety.VarietyCode, Variety.VarietyDescription, Product.ProduceId, Produce.ProduceCode,
+  Produce.ProduceDescription, Pallet.LocationRoomId, LocationRoom.LocationRoomCode, LocationRoom.LocationRoomDescription, Pallet.LocationRowId,
+  LocationRow.LocationRowCode, Pallet.LocationColumn, PalletIndicatorType.Receipt, PalletIndicatorType.IncludeInPalletLists
+FROM [dbo].[PalletToPalletIndicator]
+  INNER JOIN [dbo].[Pallet] ON PalletToPalletIndicator.PalletId = Pallet.PalletId
+  INNER JOIN [dbo].[PalletIndicator] ON PalletToPalletIndicator.PalletIndicatorId = PalletIndicator.PalletIndicatorId
+  LEFT JOIN [dbo].[PalletIndicatorType] ON PalletIndicator.PalletIndicatorTypeId = PalletIndicatorType.PalletIndicatorTypeId
+  LEFT JOIN [dbo].[Facility] ON Pallet.FacilityId = Facility.FacilityId
+  LEFT JOIN [dbo].[PalletStatus] ON Pallet.PalletStatusId = PalletStatus.PalletStatusID
+  LEFT JOIN [dbo].[PalletType] ON Pallet.PalletTypeId = PalletType.PalletTypeID
+  LEFT JOIN [dbo].[Product] ON Pallet.ProductId = Product.ProductId
+  LEFT JOIN [dbo].[Variety] ON Product.VarietyId = Variety.VarietyId
+  LEFT JOIN [dbo].[Produce] ON Product.ProduceId = Produce.ProduceId
+  LEFT JOIN [dbo].[LocationRoom] ON Pallet.LocationRoomId = LocationRoom.LocationRoomId
+  LEFT JOIN [dbo].[LocationRow] ON Pallet.LocationRowId = LocationRow.LocationRowId;
+GO
+-- issue 19 / pallet enquiry (the data service's GetPalletDetail and FM_GetTransactionDetailsForEnquiry: TransHeader.GetOutwardsTransDetailsDatasource for a pallet's creation and despatch): the pallets of a transaction with their despatch and order
+CREATE VIEW [dbo].[vw_OutwardsTransPalletCreation] AS
+SELECT TransPallet.TransHeaderID AS TransHeaderId, TransPallet.PalletID, TransPallet.PalletNumber, PalletStatus.PalletStatusDescription,
+  PalletType.PalletTypeDescription, Despatch.DespatchRef, Despatch.ConsignmentNo, Despatch.Driver, Despatch.Truck, [Order].OrderNumber,
+  Customer.CustomerDescription AS Customer, DestinationFacility.FacilityDescription AS [Destination Facility],
+  SourceFacility.FacilityDescription AS [Source Facility], OrderType.OrderTypeDescription AS [Order Type],
+  PalletFacility.FacilityDescription AS [Pallet Facility], PalletIndicatorType.PalletIndicatorTypeDescription AS [Pallet Indicator Type],
+  PalletIndicator.PalletIndicatorDescription AS [Pallet Indicator]
+FROM [dbo].[TransPallet]
+  LEFT JOIN [dbo].[PalletStatus] ON TransPallet.PalletStatusID = PalletStatus.PalletStatusID
+  LEFT JOIN [dbo].[PalletType] ON TransPallet.PalletTypeID = PalletType.PalletTypeID
+  LEFT JOIN [dbo].[Despatch] ON TransPallet.DespatchID = Despatch.DespatchID
+  LEFT JOIN [dbo].[Order] ON Despatch.OrderID = [Order].OrderID
+  LEFT JOIN [dbo].[Customer] ON [Order].CustomerID = Customer.CustomerID
+  LEFT JOIN [dbo].[OrderType] ON [Order].OrderTypeID = OrderType.OrderTypeID
+  LEFT JOIN [dbo].[Facility] AS DestinationFacility ON [Order].FacilityId = DestinationFacility.FacilityId
+  LEFT JOIN [dbo].[Facility] AS SourceFacility ON Despatch.SourceFacilityId = SourceFacility.FacilityId
+  LEFT JOIN [dbo].[Facility] AS PalletFacility ON TransPallet.FacilityId = PalletFacility.FacilityId
+  LEFT JOIN [dbo].[PalletIndicator] ON TransPallet.PalletIndicatorId = PalletIndicator.PalletIndicatorId
+  LEFT JOIN [dbo].[PalletIndicatorType] ON PalletIndicator.PalletIndicatorTypeId = PalletIndicatorType.PalletIndicatorTypeId;
+GO

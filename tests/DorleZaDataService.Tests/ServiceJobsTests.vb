@@ -1,0 +1,215 @@
+Imports DorleZa.BusinessObjects
+Imports DorleZaDataService
+Imports Xunit
+
+''' <summary>
+''' The data service's jobs after the packing run (enquiry and settings, coolstore, despatch, truck loads,
+''' counter sales, mobile ordering, quality, FreshShift), each called over SOAP through a System.ServiceModel
+''' client against the hosted service (ServiceJobsFixture), on rows made for it.
+''' </summary>
+Public Class ServiceJobsTests
+    Implements IClassFixture(Of ServiceJobsFixture)
+
+    Private ReadOnly _f As ServiceJobsFixture
+    Private ReadOnly _service As IPrintingService
+
+    Public Sub New(fixture As ServiceJobsFixture)
+        _f = fixture
+        _service = fixture.Client(Of IPrintingService)("PrintingService.svc")
+    End Sub
+
+#Region "Enquiry, master data and settings"
+
+    <Fact>
+    Public Sub SettingsAreReadLiveAndTheTabletPinIsChecked()
+        Dim facilityId As Integer = _f.FacilityId()
+        Registry.AppReg(_f.App.SysArgs).TabletPin = "4321"
+        Dim settings As DataTable = _service.GetLiveAppSettings({"TabletPin", "UseAllocatedPalletStatus"})
+        Assert.Equal("4321", settings.Rows(0)("TabletPin"))
+        Assert.Equal("False", settings.Rows(0)("UseAllocatedPalletStatus"))
+        Assert.True(_service.ValidateSettingsPin("4321"))
+        Assert.False(_service.ValidateSettingsPin("1234"))
+
+        Dim appSettings As New DataTable("AppSettings")
+        appSettings.Columns.Add("TabletPin")
+        Dim master As DataSet = _service.FetchMasterData(appSettings)
+        Assert.Equal("4321", appSettings.Rows(0)("TabletPin"))
+        Assert.Contains(master.Tables("Facility").Rows.Cast(Of DataRow), Function(r) CInt(r("FacilityId")) = facilityId)
+    End Sub
+
+    <Fact>
+    Public Sub LoginToFreshPackRequestLogsInAKnownUserOnly()
+        Dim login As MobileLoginModel = _service.LoginToFreshPackRequest("admin", "admin", "", 0, "")
+        Assert.True(login.LoginSuccessful)
+        Assert.Equal(1, login.AppUserId)
+        Assert.False(_service.LoginToFreshPackRequest("nobody", "wrong", "", 0, "").LoginSuccessful)
+    End Sub
+
+    <Fact>
+    Public Sub APalletEnquiryShowsThePalletAndItsTransactions()
+        Dim palletId As Integer
+        Dim number As String = _f.NewPallet(palletId)
+        Dim enquiry As MobilePalletEnquiryModel = _service.FM_GetPalletForEnquiry(number)
+        Assert.Equal(palletId, enquiry.Id)
+        Assert.Equal("Packhouse One", enquiry.Facility)
+
+        Dim detail As DataSet = _service.GetPalletDetail(number)
+        Assert.Equal(number, detail.Tables("PalletDetail").Rows(0)("PalletNumber"))
+        Dim header As DataRow = detail.Tables("TransactionHeaderData").Rows(0)
+        Assert.Equal(CInt(DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.PalletCreation), CInt(header("TransTypeId")))
+        Assert.Equal(number, detail.Tables("TransactionData").Rows(0)("PalletNumber"))
+        Dim details = _service.FM_GetTransactionDetailsForEnquiry(palletId, CInt(header("TransHeaderId")))
+        Assert.Equal(number, details.Single(Function(d) d.ColumnName = "PalletNumber").Values.Single())
+
+        Dim ex = Assert.ThrowsAny(Of ServiceModel.FaultException)(Sub() _service.GetPalletDetail("999999999"))
+        Assert.Contains("Unable to open pallet record", ex.Message)
+    End Sub
+
+#End Region
+
+#Region "Coolstore locations"
+
+    <Fact>
+    Public Sub APalletIsLocatedAndMovedInACoolstoreRoom()
+        Dim facilityId As Integer = _f.FacilityId()
+        ' A room for the handhelds, and a room of the coolstore map.
+        Dim roomId As Integer, rowId As Integer, areaId As Integer
+        MakeRoom("CS1", False, roomId, areaId, rowId)
+        Dim mapRoomId As Integer, mapAreaId As Integer, mapRowId As Integer
+        MakeRoom("MAP", True, mapRoomId, mapAreaId, mapRowId)
+
+        Assert.True(_service.GetLocationRooms().Rows.Cast(Of DataRow).Any(Function(r) CInt(r("ID")) = roomId), "GetLocationRooms")
+        Assert.True(_service.GetLocationRows().Rows.Cast(Of DataRow).Any(Function(r) CInt(r("ID")) = rowId), "GetLocationRows")
+        Assert.True(_service.GetLocationMapRooms(facilityId).Rows.Cast(Of DataRow).Any(Function(r) CInt(r("ID")) = mapRoomId), "GetLocationMapRooms")
+        Dim map As DataTable = _service.FetchLocationRoomMapsForFacility(facilityId)
+        Assert.Equal("R", map.Rows.Cast(Of DataRow).Single(Function(r) CInt(r("LocationRoomAreaId")) = mapAreaId)("LocationRowCode"))
+
+        Dim palletId As Integer
+        Dim number As String = _f.NewPallet(palletId)
+        Dim errMsg As String = ""
+        Assert.Equal("True", _service.LocateScannedPallet(number, roomId, rowId, 2, errMsg))
+        Assert.Equal(roomId & "/" & rowId & "/2", CStr(_f.Sql("SELECT CONCAT(LocationRoomId, '/', LocationRowId, '/', LocationColumnId) FROM dbo.Pallet WHERE PalletId = @p0", palletId)))
+        Assert.Equal("False", _service.LocateScannedPallet("999999999", roomId, rowId, 2, errMsg))
+
+        ' The map room's column 1 of row R holds no pallet yet and two heights.
+        Dim startingHeight As Integer
+        Assert.True(_service.ValidatePalletLocationHeights(mapAreaId, "R", "1", startingHeight, 2, errMsg), errMsg)
+        Assert.Equal(0, startingHeight)
+        Assert.False(_service.ValidatePalletLocationHeights(mapAreaId, "R", "1", startingHeight, 3, errMsg))
+    End Sub
+
+    ''' <summary>A room with one area and one row R of two columns and two heights.</summary>
+    Private Sub MakeRoom(code As String, mapRoom As Boolean, ByRef roomId As Integer, ByRef areaId As Integer, ByRef rowId As Integer)
+        roomId = _f.Insert("LocationRoom", "LocationRoomCode, LocationRoomDescription, FacilityId, Columns, ColumnCapacity, CapacityValidation, AllowRoomOnly, AllowRowOnly, IsCoolstoreMapRoom",
+                           code, code, _f.FacilityId(), 2, 10, False, False, False, mapRoom)
+        areaId = _f.Insert("LocationRoomArea", "LocationRoomAreaCode, LocationRoomId, LocationRoomOrientationId, LocationRoomDoorLocationId, X, Y", code, roomId, 0, 1, 0, 0)
+        rowId = _f.Insert("LocationRow", "LocationRowCode, LocationRowTypeId, LocationRoomAreaId, Columns, Height", "R", 1, areaId, 2, "2")
+        For c As Integer = 1 To 2
+            _f.Insert("LocationRowToLocationColumn", "LocationRowId, LocationColumnId", rowId, _f.Insert("LocationColumn", "LocationColumnCode", c))
+            ' LocationRowToLocationHeight's id is no identity column in the create script.
+            _f.Insert("LocationRowToLocationHeight", "LocationRowToLocationHeightId, LocationRowId, LocationHeightId", rowId * 10 + c, rowId, _f.Insert("LocationHeight", "LocationHeightCode", c))
+        Next
+    End Sub
+
+#End Region
+
+#Region "Counter sales and despatch"
+
+    <Fact>
+    Public Sub ACounterSaleMakesAnOrderAndItsDespatchWhichIsListedAndCompleted()
+        Dim facilityId As Integer = _f.FacilityId()
+        Registry.AppReg(_f.App.SysArgs).DefaultDespatchAddressType = 1
+        Registry.AppReg(_f.App.SysArgs).DaysAheadToShowOnTablet = 3
+        Registry.AppReg(_f.App.SysArgs).DefaultCurrencyId = _f.Insert("Currency", "CurrencyCode, CurrencyDescription", "NZD", "New Zealand Dollar")
+        Registry.AppReg(_f.App.SysArgs).DefaultTransportCompany = _f.Insert("TransportCompany", "TransportCompanyCode, TransportCompanyDescription", "OWN", "Own Truck")
+        Dim entityId = _f.Insert("Entity", "EntityCode", "C1")
+        _f.Insert("EntityAddress", "EntityId, EntityAddressTypeId, CareOf", entityId, 1, "Front Desk")
+        Dim customerId = _f.Insert("Customer", "CustomerCode, CustomerDescription, EntityID, OrderTypeID", "C1", "Counter Customer", entityId, 1)
+
+        Dim orderId As Integer
+        Dim orderNumber As String = ""
+        Assert.Equal("", _service.CreateNewOrder(orderId, customerId, Today.AddDays(1), orderNumber, facilityId))
+        Assert.Equal(orderNumber, CStr(_f.Sql("SELECT OrderNumber FROM dbo.[Order] WHERE OrderID = @p0 AND CustomerID = @p1", orderId, customerId)))
+        Dim despatchId = CInt(_f.Sql("SELECT DespatchID FROM dbo.Despatch WHERE OrderID = @p0", orderId))
+        Dim errMsg As String = ""
+        Assert.True(_service.SetOrderDetails(errMsg, orderId, True, "Paid at the counter"), errMsg)
+        Assert.Equal("Paid at the counter", CStr(_f.Sql("SELECT Comment FROM dbo.[Order] WHERE OrderID = @p0", orderId)))
+        Assert.True(CBool(_f.Sql("SELECT AccountPaid FROM dbo.Despatch WHERE DespatchID = @p0", despatchId)))
+        Assert.Equal(1, _service.GetTaxInvoiceFormats().Rows.Count)
+
+        Dim despatch As DataRow = _service.GetDespatches(True, facilityId, True).Rows.Cast(Of DataRow).Single(Function(r) CInt(r("DespatchID")) = despatchId)
+        Assert.Equal("Counter Customer", despatch("Customer"))
+        Assert.Equal("Front Desk", despatch("CareOf"))
+        Assert.Equal("", _service.SetDespatchLoadingComplete(despatchId, True))
+        Assert.True(CBool(_f.Sql("SELECT LoadingComplete FROM dbo.Despatch WHERE DespatchID = @p0", despatchId)))
+        Assert.DoesNotContain(_service.GetDespatches(False, facilityId, True).Rows.Cast(Of DataRow), Function(r) CInt(r("DespatchID")) = despatchId)
+
+        ' A pallet already despatched is refused.
+        Dim palletId As Integer
+        Dim number As String = _f.NewPallet(palletId, PalletStatus.PalletStatusIndex.Despatched)
+        Dim orderLines, allocatedLines, pallets, allocatedPallets As DataTable
+        Assert.Equal("False", _service.DespatchPallet(despatchId, number, orderLines, allocatedLines, pallets, allocatedPallets, errMsg, True, "tablet"))
+        Assert.Contains("already despatched", errMsg)
+    End Sub
+
+#End Region
+
+#Region "Truck loads"
+
+    <Fact>
+    Public Sub ATruckLoadIsCreatedForADriverAndTakesOnlyDespatchedPallets()
+        Dim facilityId As Integer = _f.FacilityId()
+        Dim companyId = _f.Insert("TransportCompany", "TransportCompanyCode, TransportCompanyDescription, UseForTruckloads", "TC1", "Trucks One", True)
+        Dim driverId = _f.Insert("Driver", "DriverCode, DriverName, TransportCompanyId", "D1", "Dan Driver", companyId)
+        Dim errMsg As String = ""
+        Dim truckLoadId As Integer = _service.CreateNewTruckLoad(errMsg, driverId, companyId, "TC1", Today, facilityId)
+        Assert.True(truckLoadId > 0, errMsg)
+        Dim load As DataRow = _service.GetTruckLoadsForCompany(companyId, False, facilityId).Rows.Cast(Of DataRow).Single(Function(r) CInt(r("TruckLoadId")) = truckLoadId)
+        Assert.Equal("Dan Driver", load("DriverName"))
+        Assert.Equal(1, _service.GetTruckLoad(truckLoadId).Rows.Count)
+
+        ' A pallet on no despatch is not loaded.
+        Dim palletId As Integer
+        Dim number As String = _f.NewPallet(palletId)
+        Assert.Contains("is not on a despatch", _service.LoadPalletOntoTruck(facilityId, truckLoadId, number))
+        Assert.Contains("is not on a despatch", _service.UnloadPalletFromTruck(facilityId, truckLoadId, number))
+        Assert.Equal(0, CInt(_f.Sql("SELECT COUNT(*) FROM dbo.TruckLoadPallet WHERE PalletId = @p0", palletId)))
+        Assert.Equal(0, _service.GetTruckLoadPallets(truckLoadId).Rows.Count)
+    End Sub
+
+#End Region
+
+#Region "Mobile ordering"
+
+    <Fact>
+    Public Sub TheTabletFetchesFacilitiesAndMobileCustomers()
+        Dim facilityId As Integer = _f.FacilityId()
+        Dim customerId = _f.Insert("Customer", "CustomerCode, CustomerDescription, Blocked, EnableMobileOrders", "M1", "Mobile Customer", False, True)
+        Assert.Contains(_service.FetchMobileFacilities(Nothing), Function(m) m.Id = facilityId AndAlso m.FacilityCode = "PH1")
+        Assert.Contains(_service.FetchMobileCustomers(Nothing), Function(m) m.Id = customerId AndAlso m.CustomerCode = "M1")
+    End Sub
+
+#End Region
+
+#Region "Quality"
+
+    <Fact>
+    Public Sub QualityListsGradesAndGradersRefusesAnUnknownPackrunAndLetsAnyUserIn()
+        Dim qm = _f.Client(Of IQMService)("QMService.svc")
+        _f.Insert("Grade", "GradeCode, GradeDescription", "G1", "Class One")
+        Assert.Equal("Class One", qm.GetFruitClasses().Rows.Cast(Of DataRow).Single(Function(r) r("FruitClassCode").ToString() = "G1")("FruitClassDescription"))
+        _f.Insert("Grader", "GraderCode, GraderDescription, FacilityId", "GR1", "Grader One", _f.FacilityId())
+        Assert.Equal("PH1", qm.GetPackhouseGraders().Rows.Cast(Of DataRow).Single(Function(r) r("PackhouseGraderCode").ToString() = "GR1")("Packhouse"))
+        Dim resultMessage As String = ""
+        Assert.False(qm.GetCurrentBatchForPackrun("NOSUCHRUN", resultMessage))
+        Assert.Contains("Could not open packrun record", resultMessage)
+        ' LoginToFreshPack accepts any user, as first written.
+        Dim errMsg As String = ""
+        Dim userId As Integer
+        Dim fullName As String = ""
+        Assert.True(qm.LoginToFreshPack("nobody", "wrong", errMsg, userId, fullName))
+    End Sub
+
+#End Region
+
+End Class

@@ -175,6 +175,8 @@ Public Class ServiceJobsTests
         Assert.Contains("is not on a despatch", _service.UnloadPalletFromTruck(facilityId, truckLoadId, number))
         Assert.Equal(0, CInt(_f.Sql("SELECT COUNT(*) FROM dbo.TruckLoadPallet WHERE PalletId = @p0", palletId)))
         Assert.Equal(0, _service.GetTruckLoadPallets(truckLoadId).Rows.Count)
+        Assert.False(_service.PrintTruckLoad(errMsg, truckLoadId, 999))
+        Assert.Equal("Record Not Found", errMsg)
     End Sub
 
 #End Region
@@ -182,11 +184,19 @@ Public Class ServiceJobsTests
 #Region "Mobile ordering"
 
     <Fact>
-    Public Sub TheTabletFetchesFacilitiesAndMobileCustomers()
+    Public Sub TheTabletFetchesFacilitiesAndCustomersAndCreatesAnOrder()
         Dim facilityId As Integer = _f.FacilityId()
         Dim customerId = _f.Insert("Customer", "CustomerCode, CustomerDescription, Blocked, EnableMobileOrders", "M1", "Mobile Customer", False, True)
         Assert.Contains(_service.FetchMobileFacilities(Nothing), Function(m) m.Id = facilityId AndAlso m.FacilityCode = "PH1")
         Assert.Contains(_service.FetchMobileCustomers(Nothing), Function(m) m.Id = customerId AndAlso m.CustomerCode = "M1")
+
+        Dim order As New MobileOrderModel With {.Id = -1, .CustomerId = customerId, .OrderDate = Today, .RequiredDate = Today.AddDays(2),
+            .PurchaseOrderNumber = "PO-7", .OrderLines = New List(Of MobileOrderLineModel)}
+        Dim created = _service.CreateOrders(New List(Of MobileOrderModel) From {order})
+        Assert.True(created.Response.Result, created.Response.ErrorMessage)
+        Dim made As MobileOrderModel = created.Data.Single()
+        Assert.True(made.Id > 0, String.Join("; ", made.ValidationErrors))
+        Assert.Equal("PO-7", CStr(_f.Sql("SELECT PONumber FROM dbo.[Order] WHERE OrderID = @p0 AND CustomerID = @p1", made.Id, customerId)))
     End Sub
 
 #End Region

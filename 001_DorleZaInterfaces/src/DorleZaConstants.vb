@@ -213,6 +213,7 @@ Public Class DorleZaConstants
     ''' ReturnInwardsPallet and ReturnInwardsPack, StockReturnHelper's returned pallets and packs, are the
     ''' ReturnInwardsPalletTransaction and ReturnInwardsPackTransaction that return them.
     ''' Add_Pack, which Pack.CreatePacks and CopyPack use, is NewPack too.
+    ''' Locate, which Pallet.ApplyPalletLocation uses, is LocatePallet; NewPallet is TransType's PalletCreation, whose details the pallet enquiry (TransHeader.GetOutwardsTransDetailsDatasource) reads.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -330,7 +331,7 @@ Public Class DorleZaConstants
         IssuePallet = 206
         LinePickTransfer = 207
         LoadTruck = 208
-        Locate = 209
+        Locate = LocatePallet
         LocatePallet = 37
         ManuallyReceiptPalletsAtReceiptOrHub = 210
         MarketAdjustment = 211
@@ -348,7 +349,7 @@ Public Class DorleZaConstants
         NewDebitNote = 223
         NewPack = 224
         NewPackaging = 225
-        NewPallet = 226
+        NewPallet = PalletCreation
         NewReceipt = 227
         NewSupplyPack = 228
         NewSupplyPackaging = 229

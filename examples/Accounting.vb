@@ -86,6 +86,83 @@ Public Module Accounting
         Return 0
     End Function
 
+    ''' <summary>
+    ''' bc-import url client-id secret company: puts two payment terms (14 days; 20th of next month) and a customer
+    ''' of posting group DOMESTIC on the Business Central stand-in, as its users would, then runs BCImport for
+    ''' payment terms and customers (a customer data mapping for DOMESTIC made first) and shows the rows it wrote.
+    ''' </summary>
+    Public Function BusinessCentralImportCommand(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        If args.Length < 4 Then
+            Console.Error.WriteLine("usage: bc-import url client-id secret company")
+            Return 2
+        End If
+        UseBusinessCentral(sysArgs, args(0), args(1), args(2), args(3))
+        Dim stamp As String = DateTime.Now.ToString("HHmmss")
+        PostToBusinessCentral(args(0), args(1), args(2), args(3), "paymentTerms",
+            New With {.code = "14D" & stamp, .description = "14 days", .dueDateCalculation = "14D"},
+            New With {.code = "20M" & stamp, .description = "20th of next month", .dueDateCalculation = "CM+20D"})
+        PostToBusinessCentral(args(0), args(1), args(2), args(3), "customers",
+            New With {.no = "C" & stamp, .name = "Harbour Fruit", .address = "12 Wharf Rd", .city = "Napier", .postCode = "4110",
+                      .countryRegionCode = "NZ", .email = "orders@harbour.test", .phoneNo = "06 835 0000", .customerPostingGroup = "DOMESTIC",
+                      .paymentTermsCode = "14D" & stamp, .blocked = ""})
+        MakeCustomerDataMapping(sysArgs, "DOMESTIC")
+
+        Dim import As New DorleZa.DataImport.BCImport(sysArgs) With {.TablesToImport = New List(Of String) From {"PaymentTerms", "Customer"}}
+        Dim failed As Boolean = False
+        AddHandler import.ImportError, Sub(m)
+                                           Console.Error.WriteLine("import error: " & m)
+                                           failed = True
+                                       End Sub
+        AddHandler import.ProgressChanged, Sub(p, m)
+                                               If Not String.IsNullOrEmpty(m) Then Console.Error.WriteLine("import: " & m)
+                                           End Sub
+        import.ImportMasterData()
+
+        For Each code In {"14D" & stamp, "20M" & stamp}
+            Dim terms As New PaymentTerms(sysArgs)
+            If terms.OpenRecordByPaymentTermsCode(code).Result <> IMethodResult.MethodResultStatus.Success Then failed = True : Continue For
+            Console.WriteLine("payment terms {0}: {1}, {2} days, from end of month {3}", code, terms.PaymentTermsText, terms.NumberOfDays, terms.FromEndOfMonth)
+        Next
+        Dim cust As New Customer(sysArgs)
+        If cust.OpenRecordByCustomerCode("C" & stamp).Result <> IMethodResult.MethodResultStatus.Success Then
+            Console.Error.WriteLine("customer C{0} was not imported", stamp)
+            Return 1
+        End If
+        Dim custTerms As New PaymentTerms(sysArgs)
+        custTerms.OpenRecord(cust.PaymentTermsId)
+        Console.WriteLine("customer {0}: {1}, entity {2}, e-mail {3}, payment terms {4}", cust.CustomerCode, cust.CustomerDescription,
+                          cust.Entity.EntityCode, cust.Email, custTerms.PaymentTermsCode)
+        Return If(failed, 1, 0)
+    End Function
+
+    ''' <summary>A customer data mapping for a Business Central posting group, with an entity type and address type of its own.</summary>
+    Public Sub MakeCustomerDataMapping(ByVal sysArgs As ISystemArguments, ByVal postingGroup As String)
+        Dim existing = New DataMapping(sysArgs).ListAsDataMappingsByDataMappingRecordTypeId(2, Date.Now)
+        If existing.Any(Function(x) x.PostingGroup = postingGroup) Then Return
+        Dim entityType As New EntityType(sysArgs) With {.EntityTypeDescription = "Customer"}
+        Check(entityType.SaveRecord())
+        Dim addressType As New EntityAddressType(sysArgs) With {.EntityAddressTypeDescription = "Invoice"}
+        Check(addressType.SaveRecord())
+        Check(New DataMapping(sysArgs) With {.DataMappingRecordTypeId = 2, .PostingGroup = postingGroup, .EntityTypeId = CInt(entityType.ID),
+            .EntityAddressTypeId = CInt(addressType.ID), .InvoiceAddressTypeId = CInt(addressType.ID)}.SaveRecord())
+    End Sub
+
+    ''' <summary>Posts records to a company's set on the Business Central stand-in, signed in with the client's credentials.</summary>
+    Public Sub PostToBusinessCentral(ByVal url As String, ByVal clientId As String, ByVal secret As String, ByVal company As String, ByVal entitySet As String, ByVal ParamArray records() As Object)
+        Using client As New Net.Http.HttpClient()
+            Dim form As New Net.Http.FormUrlEncodedContent(New Dictionary(Of String, String) From {
+                {"client_id", clientId}, {"client_secret", secret}, {"grant_type", "client_credentials"}})
+            Dim tokenReply = client.PostAsync(url & "/token", form).Result
+            tokenReply.EnsureSuccessStatusCode()
+            Dim token = CStr(Newtonsoft.Json.Linq.JObject.Parse(tokenReply.Content.ReadAsStringAsync().Result)("access_token"))
+            client.DefaultRequestHeaders.Add("Authorization", "Bearer " & token)
+            For Each record In records
+                Dim body As New Net.Http.StringContent(Newtonsoft.Json.JsonConvert.SerializeObject(record), Text.Encoding.UTF8, "application/json")
+                client.PostAsync($"{url}/api/v2.0/companies(name ='{company}')/{entitySet}", body).Result.EnsureSuccessStatusCode()
+            Next
+        End Using
+    End Sub
+
 #End Region
 
     ''' <summary>The sales invoice lines of one invoice as the accounting export screen lists them (TypeId 1).</summary>

@@ -10,7 +10,8 @@ Public Module Program
     ''' <summary>The commands by name; each takes the system arguments and its own arguments, and returns the exit code.</summary>
     Private ReadOnly Commands As New Dictionary(Of String, Func(Of ISystemArguments, String(), Integer))(StringComparer.OrdinalIgnoreCase) From {
         {"myob-advance-export", AddressOf Accounting.MyobAdvanceExportCommand},
-        {"bc-export", AddressOf Accounting.BusinessCentralExportCommand}
+        {"bc-export", AddressOf Accounting.BusinessCentralExportCommand},
+        {"bc-import", AddressOf Accounting.BusinessCentralImportCommand}
     }
 
     Public Function Main(ByVal args() As String) As Integer

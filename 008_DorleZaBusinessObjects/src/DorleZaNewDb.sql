@@ -528,7 +528,7 @@ CREATE TABLE [dbo].[CustomPalletCardReportFormat] (
 )
 GO
 CREATE TABLE [dbo].[DataMapping] (
-  [DataMappingId] INT NOT NULL PRIMARY KEY, [DataMappingRecordTypeId] INT DEFAULT -1,
+  [DataMappingId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [DataMappingRecordTypeId] INT DEFAULT -1,
   [PostingGroup] NVARCHAR(MAX) DEFAULT '', [EntityTypeId] INT DEFAULT -1, [EntityAddressTypeId] INT DEFAULT -1,
   [InvoiceAddressTypeId] INT DEFAULT -1, [DeletedDate] DATETIME DEFAULT '20991231',
   [CreatedDateTime] DATETIME DEFAULT GETDATE(), [ConcurTimeStamp] ROWVERSION NOT NULL

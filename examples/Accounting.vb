@@ -135,6 +135,67 @@ Public Module Accounting
         Return If(failed, 1, 0)
     End Function
 
+    ''' <summary>
+    ''' bc-packaging-receipts url client-id secret company: puts a packaging vendor (posting group PACKAGING), a
+    ''' consumable item and a goods receipt of two lines (two lots into facility WH{stamp}) on the Business Central
+    ''' stand-in, then runs PackagingReceiptImport and shows the supplier, material, receipt and inventory it wrote.
+    ''' </summary>
+    Public Function PackagingReceiptImportCommand(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        If args.Length < 4 Then
+            Console.Error.WriteLine("usage: bc-packaging-receipts url client-id secret company")
+            Return 2
+        End If
+        UseBusinessCentral(sysArgs, args(0), args(1), args(2), args(3))
+        Dim stamp As String = DateTime.Now.ToString("HHmmss")
+        MakePackagingReceiptsToImport(sysArgs, args(0), args(1), args(2), args(3), stamp)
+
+        Dim result As IMethodResult = New DorleZa.DataImport.BusinessCentral.PackagingReceiptImport(sysArgs, Nothing).Import().Result
+        If Not result.IsSuccessful Then
+            Console.Error.WriteLine("import failed: " & result.ErrorMessage)
+            Return 1
+        End If
+        Dim receipt As New PackagingMaterialReceipt(sysArgs)
+        Dim receiptArgs As New PackagingMaterialReceipt.FilterArguments
+        receiptArgs.PoNumber = "GRN" & stamp
+        Check(receipt.OpenRecordByFilterArguments(receiptArgs))
+        Dim supplier As New PackagingMaterialSupplier(sysArgs)
+        Check(supplier.OpenRecord(receipt.PackagingMaterialSupplierId))
+        Console.WriteLine("receipt {0} ({1}) from {2} {3} into facility {4}", receipt.PoNumber, receipt.ReceiptNumber, supplier.PackagingMaterialSupplierCode,
+                          supplier.PackagingMaterialSupplierDescription, receipt.FacilityId)
+        Dim lineArgs As New PackagingMaterialReceiptMaterial.FilterArguments
+        lineArgs.PackagingMaterialReceiptId = CInt(receipt.ID)
+        For Each line As DataRow In DirectCast(New PackagingMaterialReceiptMaterial(sysArgs).FetchListWithProperties(lineArgs, {"PackagingMaterialId", "BatchNumber", "Quantity"}), DataTable).Rows
+            Console.WriteLine("  material {0}, lot {1}: {2}", line("PackagingMaterialId"), line("BatchNumber"), line("Quantity"))
+        Next
+        Console.WriteLine("last receipt entry processed: {0}", Registry.AppReg(sysArgs).BcLastProcessedPackagingReceiptEntryNo)
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' The facility and vendor data mapping that a packaging receipt names, and the receipt's records on the stand-in;
+    ''' packaging is tracked by batch (the receipt's lots).
+    ''' </summary>
+    Public Sub MakePackagingReceiptsToImport(ByVal sysArgs As ISystemArguments, ByVal url As String, ByVal clientId As String, ByVal secret As String, ByVal company As String, ByVal stamp As String)
+        Registry.AppReg(sysArgs).TrackPackagingByBatchAndLocation = True
+        Check(New Facility(sysArgs) With {.FacilityCode = "WH" & stamp, .FacilityDescription = "Packaging store"}.SaveRecord())
+        Dim existing = New DataMapping(sysArgs).ListAsDataMappingsByDataMappingRecordTypeId(3, Date.Now)
+        If Not existing.Any(Function(x) x.PostingGroup = "PACKAGING") Then
+            Check(New DataMapping(sysArgs) With {.DataMappingRecordTypeId = 3, .PostingGroup = "PACKAGING"}.SaveRecord())
+        End If
+        PostToBusinessCentral(url, clientId, secret, company, "vendors",
+            New With {.no = "V" & stamp, .name = "Carton Makers", .vendorPostingGroup = "PACKAGING"})
+        PostToBusinessCentral(url, clientId, secret, company, "items",
+            New With {.no = "CTN" & stamp, .description = "Export carton 18kg", .baseUnitOfMeasure = "EA", .itemCategoryCode = "CONSUM"})
+        Dim entry As Integer = CInt(stamp)
+        PostToBusinessCentral(url, clientId, secret, company, "itemReceiptLines",
+            New With {.documentNumber = "GRN" & stamp, .entryNo = entry, .number = "CTN" & stamp, .description = "Carton", .locationCode = "WH" & stamp,
+                      .binCode = "A1", .unitOfMeasureCode = "EA", .unitCost = 1.2D, .quantity = 500D, .qtyPerUnitOfMeasure = 1D, .vendorNo = "V" & stamp,
+                      .lotNo = "L1", .receiptDate = Today.ToString("yyyy-MM-dd"), .itemCategoryCode = "CONSUM"},
+            New With {.documentNumber = "GRN" & stamp, .entryNo = entry + 1, .number = "CTN" & stamp, .description = "Carton", .locationCode = "WH" & stamp,
+                      .binCode = "A1", .unitOfMeasureCode = "EA", .unitCost = 1.2D, .quantity = 250D, .qtyPerUnitOfMeasure = 1D, .vendorNo = "V" & stamp,
+                      .lotNo = "L2", .receiptDate = Today.ToString("yyyy-MM-dd"), .itemCategoryCode = "CONSUM"})
+    End Sub
+
     ''' <summary>A customer data mapping for a Business Central posting group, with an entity type and address type of its own.</summary>
     Public Sub MakeCustomerDataMapping(ByVal sysArgs As ISystemArguments, ByVal postingGroup As String)
         Dim existing = New DataMapping(sysArgs).ListAsDataMappingsByDataMappingRecordTypeId(2, Date.Now)

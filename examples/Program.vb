@@ -11,7 +11,8 @@ Public Module Program
     Private ReadOnly Commands As New Dictionary(Of String, Func(Of ISystemArguments, String(), Integer))(StringComparer.OrdinalIgnoreCase) From {
         {"myob-advance-export", AddressOf Accounting.MyobAdvanceExportCommand},
         {"bc-export", AddressOf Accounting.BusinessCentralExportCommand},
-        {"bc-import", AddressOf Accounting.BusinessCentralImportCommand}
+        {"bc-import", AddressOf Accounting.BusinessCentralImportCommand},
+        {"bc-packaging-receipts", AddressOf Accounting.PackagingReceiptImportCommand}
     }
 
     Public Function Main(ByVal args() As String) As Integer

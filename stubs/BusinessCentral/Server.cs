@@ -2,7 +2,8 @@
 // PackagingReceiptImport call it, and for the token endpoint they sign in at:
 //   POST /token (form client_id, client_secret, grant_type=client_credentials): a bearer token for the client it knows;
 //   under any path, /companies(name ='X')/{set}: POST keeps a record (with a new id) in that company's set and gives it
-//   back, GET lists the set as {"value": [...]}, with $filter of "field eq 'text'" terms joined by "and".
+//   back, GET lists the set as {"value": [...]}, with $filter of terms "field eq 'text'" or "field gt|ge|lt|le|eq number"
+//   joined by "and" or "or" (parentheses around terms), then $skip and $top.
 // A record posted to integrationTransactions is processed as the exports expect: its payload must be a JSON document
 // with a documentNumber (or lines) and its "response" tells the errors found as {"errors": [...]}.
 // Every API call needs a token that this server issued.
@@ -91,7 +92,31 @@ namespace BusinessCentralStandIn
             new JObject { ["error"] = new JObject { ["code"] = code, ["message"] = message } }.ToString(Formatting.None);
 
         static readonly Regex SetPath = new Regex(@"/companies\(name\s*=\s*'(?<company>[^']*)'\)/(?<set>[A-Za-z0-9_]+)$", RegexOptions.IgnoreCase);
-        static readonly Regex FilterTerm = new Regex(@"^\(*\s*(?<field>[A-Za-z0-9_]+)\s+eq\s+'(?<value>(?:[^']|'')*)'\s*\)*$", RegexOptions.IgnoreCase);
+        static readonly Regex FilterTerm = new Regex(@"^\(*\s*(?<field>[A-Za-z0-9_]+)\s+(?<op>eq|gt|ge|lt|le)\s+(?:'(?<text>(?:[^']|'')*)'|(?<number>-?[0-9.]+))\s*\)*$", RegexOptions.IgnoreCase);
+
+        /// <summary>Whether a record passes a $filter: "or" of "and" groups of terms.</summary>
+        static bool Passes(JObject o, string filter)
+        {
+            return Regex.Split(filter, @"\s+or\s+", RegexOptions.IgnoreCase).Any(group =>
+                Regex.Split(group, @"\s+and\s+", RegexOptions.IgnoreCase).All(term =>
+                {
+                    var t = FilterTerm.Match(term.Trim());
+                    if (!t.Success) throw new FormatException("Filter not understood here: " + term);
+                    var v = o.GetValue(t.Groups["field"].Value, StringComparison.OrdinalIgnoreCase);
+                    if (t.Groups["text"].Success)
+                        return t.Groups["op"].Value.ToLower() == "eq" && string.Equals((string)v, t.Groups["text"].Value.Replace("''", "'"), StringComparison.OrdinalIgnoreCase);
+                    if (v == null || !decimal.TryParse((string)v, System.Globalization.NumberStyles.Any, System.Globalization.CultureInfo.InvariantCulture, out var have)) return false;
+                    var want = decimal.Parse(t.Groups["number"].Value, System.Globalization.CultureInfo.InvariantCulture);
+                    switch (t.Groups["op"].Value.ToLower())
+                    {
+                        case "gt": return have > want;
+                        case "ge": return have >= want;
+                        case "lt": return have < want;
+                        case "le": return have <= want;
+                        default: return have == want;
+                    }
+                }));
+        }
 
         int Handle(Request r, out string reply)
         {
@@ -130,14 +155,10 @@ namespace BusinessCentralStandIn
             {
                 IEnumerable<JObject> rows = Records(m.Groups["company"].Value, m.Groups["set"].Value);
                 var filter = query["$filter"];
-                if (!string.IsNullOrEmpty(filter))
-                    foreach (var term in Regex.Split(filter, @"\s+and\s+", RegexOptions.IgnoreCase))
-                    {
-                        var t = FilterTerm.Match(term.Trim());
-                        if (!t.Success) { reply = Error("BadRequest", "Filter not understood here: " + term); return 400; }
-                        string field = t.Groups["field"].Value, value = t.Groups["value"].Value.Replace("''", "'");
-                        rows = rows.Where(o => string.Equals((string)o.GetValue(field, StringComparison.OrdinalIgnoreCase), value, StringComparison.OrdinalIgnoreCase));
-                    }
+                try { if (!string.IsNullOrEmpty(filter)) rows = rows.Where(o => Passes(o, filter)).ToList(); }
+                catch (FormatException ex) { reply = Error("BadRequest", ex.Message); return 400; }
+                if (int.TryParse(query["$skip"], out var skip)) rows = rows.Skip(skip);
+                if (int.TryParse(query["$top"], out var top)) rows = rows.Take(top);
                 reply = new JObject { ["value"] = new JArray(rows) }.ToString(Formatting.None);
                 return 200;
             }

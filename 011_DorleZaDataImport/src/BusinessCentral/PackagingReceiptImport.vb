@@ -429,7 +429,7 @@ Namespace BusinessCentral
             Dim dm As New DataMapping(_sysArgs, _dbTrans)
             Dim filterArgs As New DataMapping.FilterArguments
             filterArgs.DataMappingRecordTypeId = 3
-            Dim vendorGroups = dm.FetchListWithProperties(filterArgs, {"PostingGroup"}).AsEnumerable
+            Dim vendorGroups = DirectCast(dm.FetchListWithProperties(filterArgs, {"PostingGroup"}), DataTable).AsEnumerable
             Return vendorGroups.Select(Function(dr) dr.NzStr("PostingGroup")).Distinct.ToList
         End Function
 

@@ -80,4 +80,48 @@ Public Class BusinessCentralImportTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub PackagingReceiptImportMakesTheSupplierMaterialAndReceiptOfEachLotAndNotesTheLastEntry()
+        Using bc As New BusinessCentralStandIn.Server("http://127.0.0.1:0", "dorleza", "s3cret")
+            DorleZaExamples.Accounting.UseBusinessCentral(_sysArgs, bc.Url, "dorleza", "s3cret", "Produce Co")
+            DorleZaExamples.Accounting.MakePackagingReceiptsToImport(_sysArgs, bc.Url, "dorleza", "s3cret", "Produce Co", "300001")
+
+            Dim result = New BusinessCentral.PackagingReceiptImport(_sysArgs, Nothing).Import().Result
+
+            Assert.True(result.IsSuccessful, result.ErrorMessage)
+            Dim receipt As New PackagingMaterialReceipt(_sysArgs)
+            Dim receiptArgs As New PackagingMaterialReceipt.FilterArguments
+            receiptArgs.PoNumber = "GRN300001"
+            Assert.True(receipt.OpenRecordByFilterArguments(receiptArgs).IsSuccessful)
+            Dim supplier As New PackagingMaterialSupplier(_sysArgs)
+            Assert.True(supplier.OpenRecord(receipt.PackagingMaterialSupplierId).IsSuccessful)
+            Assert.Equal({"V300001", "Carton Makers"}, {supplier.PackagingMaterialSupplierCode, supplier.PackagingMaterialSupplierDescription})
+            Dim lineArgs As New PackagingMaterialReceiptMaterial.FilterArguments
+            lineArgs.PackagingMaterialReceiptId = CInt(receipt.ID)
+            Dim lines = DirectCast(New PackagingMaterialReceiptMaterial(_sysArgs).FetchListWithProperties(lineArgs, {"BatchNumber", "Quantity"}), DataTable)
+            Assert.Equal({"L1:500", "L2:250"}, lines.AsEnumerable().Select(Function(r) $"{r("BatchNumber")}:{CDec(r("Quantity")):0}").OrderBy(Function(x) x).ToArray())
+            Dim material As New PackagingMaterial(_sysArgs)
+            Dim materialArgs As New PackagingMaterial.FilterArguments
+            materialArgs.PackagingMaterialCode = "CTN300001"
+            Assert.True(material.OpenRecordByFilterArguments(materialArgs).IsSuccessful)
+            Assert.Equal("Export carton 18kg", material.PackagingMaterialDescription)
+            Assert.Equal(300002, Registry.AppReg(_sysArgs).BcLastProcessedPackagingReceiptEntryNo)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PackagingReceiptImportFailsWithoutWritingWhenTheTokenIsRefused()
+        Using bc As New BusinessCentralStandIn.Server("http://127.0.0.1:0", "dorleza", "s3cret")
+            DorleZaExamples.Accounting.MakePackagingReceiptsToImport(_sysArgs, bc.Url, "dorleza", "s3cret", "Produce Co", "300003")
+            DorleZaExamples.Accounting.UseBusinessCentral(_sysArgs, bc.Url, "dorleza", "wrong", "Produce Co")
+
+            Dim result = New BusinessCentral.PackagingReceiptImport(_sysArgs, Nothing).Import().Result
+
+            Assert.False(result.IsSuccessful)
+            Dim receiptArgs As New PackagingMaterialReceipt.FilterArguments
+            receiptArgs.PoNumber = "GRN300003"
+            Assert.False(New PackagingMaterialReceipt(_sysArgs).OpenRecordByFilterArguments(receiptArgs).IsSuccessful)
+        End Using
+    End Sub
+
 End Class

@@ -282,6 +282,62 @@ Public Module Accounting
 
 #End Region
 
+#Region " ALRATRA "
+
+    ''' <summary>
+    ''' alratra-upload url user password archive-folder: the settings and records of UseAlratra; AlratraDataExport's
+    ''' UploadData for this week then writes the trays file to the archive folder and uploads it to the ALRATRA upload
+    ''' stand-in (stubs/AlratraUpload) at url. No packs are made here, so the file holds its header line only.
+    ''' </summary>
+    Public Function AlratraUploadCommand(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        If args.Length < 4 Then
+            Console.Error.WriteLine("usage: alratra-upload url user password archive-folder")
+            Return 2
+        End If
+        UseAlratra(sysArgs, args(0), args(1), args(2), args(3), DateTime.Now.ToString("HHmmss"))
+
+        Dim export As New AlratraDataExport(sysArgs)
+        AddHandler export.ReportProgress, Sub(p, m) Console.Write(m)
+        Dim result As IMethodResult = export.UploadData(Today.AddDays(-7), Today.AddDays(1))
+        If result.Result <> IMethodResult.MethodResultStatus.Complete Then
+            Console.Error.WriteLine("upload failed: " & result.ErrorMessage)
+            Return 1
+        End If
+        Console.WriteLine("uploaded to " & args(0))
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' A packer, its packhouse and this season (one made, ALRATRA season "A{yy}", unless one holds today), set as the
+    ''' export's packer and season, and
+    ''' the ALRATRA settings that the export reads.
+    ''' </summary>
+    Public Sub UseAlratra(ByVal sysArgs As ISystemArguments, ByVal url As String, ByVal user As String, ByVal password As String, ByVal archiveFolder As String, ByVal stamp As String)
+        Dim packer As New Packer(sysArgs) With {.PackerCode = "PK" & stamp, .PackerDescription = "Packhouse", .PackerPackingCode = CStr(10 + CInt(stamp.Substring(4)) Mod 90),
+            .NextUniquePackNumber = 1, .NextUniquePalletNumber = 1, .BatchCreationRuleId = BatchCreationRule.BatchCreationRuleIndex.BatchPerPlanting}
+        Check(packer.SaveRecord())
+        Check(New Facility(sysArgs) With {.FacilityCode = "PH" & stamp, .FacilityDescription = "Packhouse", .PackerId = CInt(packer.ID)}.SaveRecord())
+        Dim season As New Season(sysArgs)
+        Dim current As New Season.FilterArguments
+        current.StartDate("<=") = Today
+        current.EndDate(">=") = Today
+        If season.OpenRecordByFilterArguments(current).Result <> IMethodResult.MethodResultStatus.Success Then
+            season = New Season(sysArgs) With {.SeasonCode = "S" & stamp, .AlratraSeason = "A" & Today.ToString("yy"), .StartDate = Today.AddDays(-30), .EndDate = Today.AddDays(30)}
+            Check(season.SaveRecord())
+        End If
+        IO.Directory.CreateDirectory(archiveFolder)
+        With Registry.AppReg(sysArgs)
+            .AlratraWebserviceUrl = url
+            .AlratraUserName = user
+            .AlratraPassword = password
+            .AlratraArchiveFolder = archiveFolder
+            .AlratraExportPackerId = CInt(packer.ID)
+            .AlratraSeasonId = CInt(season.ID)
+        End With
+    End Sub
+
+#End Region
+
     Private Sub Check(ByVal result As IMethodResult)
         If result.Result <> IMethodResult.MethodResultStatus.Successful Then
             Throw New ApplicationException(result.ErrorMessage & " " & result.ToValidationString())

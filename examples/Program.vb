@@ -12,7 +12,8 @@ Public Module Program
         {"myob-advance-export", AddressOf Accounting.MyobAdvanceExportCommand},
         {"bc-export", AddressOf Accounting.BusinessCentralExportCommand},
         {"bc-import", AddressOf Accounting.BusinessCentralImportCommand},
-        {"bc-packaging-receipts", AddressOf Accounting.PackagingReceiptImportCommand}
+        {"bc-packaging-receipts", AddressOf Accounting.PackagingReceiptImportCommand},
+        {"alratra-upload", AddressOf Accounting.AlratraUploadCommand}
     }
 
     Public Function Main(ByVal args() As String) As Integer

@@ -5127,3 +5127,26 @@ FROM [dbo].[SalesInvoiceLine] sil
   LEFT JOIN [dbo].[UnitOfMeasure] u ON u.[UnitOfMeasureId] = p.[DefaultUnitOfMeasureId]
 WHERE sil.[DeletedDate] = '20991231';
 GO
+-- issue 24, AlratraDataExport (010): trays packed per day, grower, product and season. The packer is the packing
+-- facility's, the grower the planting's supplier, the season the one whose dates hold the pack date.
+CREATE VIEW [dbo].[vw_ALRATRADataExport] AS
+SELECT sup.[SupplierCode], gm.[Code] AS [GrowingMethodCode], CAST(p.[PackedOnDate] AS DATE) AS [PackedOnDate],
+  ps.[ProductSizeCode], g.[Tag], COUNT(p.[PackID]) AS [Trays], pk.[PackerCode], pk.[PackerId], pr.[ProduceId], v.[VarietyCode],
+  g.[ALRATRACode] AS [GradeALRATRACode], pr.[InwardsProduct], s.[AlratraSeason] AS [Season],
+  ISNULL(g.[SendAsKgsToALRATRA], 0) AS [SendAsKgsToALRATRA], SUM(p.[Weight]) AS [Weight], s.[SeasonId]
+FROM [dbo].[Pack] p
+  INNER JOIN [dbo].[Product] pr ON pr.[ProductId] = p.[ProductID]
+  INNER JOIN [dbo].[Facility] f ON f.[FacilityId] = p.[FacilityId]
+  INNER JOIN [dbo].[Packer] pk ON pk.[PackerId] = f.[PackerId]
+  LEFT JOIN [dbo].[Planting] pl ON pl.[PlantingId] = p.[PlantingID]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = pl.[SupplierModuleId]
+  LEFT JOIN [dbo].[Supplier] sup ON sup.[SupplierId] = sm.[SupplierId]
+  LEFT JOIN [dbo].[GrowingMethod] gm ON gm.[GrowingMethodId] = pl.[GrowingMethodId]
+  LEFT JOIN [dbo].[Grade] g ON g.[GradeId] = pr.[GradeId]
+  LEFT JOIN [dbo].[Variety] v ON v.[VarietyId] = pr.[VarietyId]
+  LEFT JOIN [dbo].[ProductSize] ps ON ps.[ProductSizeId] = pr.[ProductSizeId]
+  LEFT JOIN [dbo].[Season] s ON s.[StartDate] <= p.[PackedOnDate] AND s.[EndDate] >= p.[PackedOnDate]
+WHERE p.[DeletedDate] = '20991231'
+GROUP BY sup.[SupplierCode], gm.[Code], CAST(p.[PackedOnDate] AS DATE), ps.[ProductSizeCode], g.[Tag], pk.[PackerCode], pk.[PackerId],
+  pr.[ProduceId], v.[VarietyCode], g.[ALRATRACode], pr.[InwardsProduct], s.[AlratraSeason], ISNULL(g.[SendAsKgsToALRATRA], 0), s.[SeasonId];
+GO

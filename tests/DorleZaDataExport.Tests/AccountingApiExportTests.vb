@@ -109,4 +109,35 @@ Public Class AccountingApiExportTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AlratraUploadSendsTheTraysFileItWroteToTheArchive()
+        Using alratra As New AlratraUploadStandIn.Server("http://127.0.0.1:0", "packhouse", "pw")
+            Dim archive = IO.Path.Combine(IO.Path.GetTempPath(), "alratra-" & Guid.NewGuid().ToString("N"))
+            DorleZaExamples.Accounting.UseAlratra(_sysArgs, alratra.Url, "packhouse", "pw", archive, "400001")
+
+            Dim result = New DorleZa.DataExport.AlratraDataExport(_sysArgs).UploadData(Today.AddDays(-7), Today)
+
+            Assert.True(result.Result = IMethodResult.MethodResultStatus.Complete, result.ErrorMessage)
+            Dim sent = alratra.Files.Single()
+            Assert.Matches("^AICPKR_A\d\dPK400001_\d{8}_\d{6}\.csv$", sent.Key)
+            Dim archived = IO.Directory.GetFiles(archive).Single()
+            Assert.Equal(IO.File.ReadAllText(archived), AlratraUploadStandIn.Server.Text(sent.Value))
+            Assert.StartsWith("season,packercode,grower,variety,growmethod,packdate,size,class,trays", AlratraUploadStandIn.Server.Text(sent.Value))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AlratraUploadFailsWithTheServicesMessageWhenTheLoginIsRefused()
+        Using alratra As New AlratraUploadStandIn.Server("http://127.0.0.1:0", "packhouse", "pw")
+            Dim archive = IO.Path.Combine(IO.Path.GetTempPath(), "alratra-" & Guid.NewGuid().ToString("N"))
+            DorleZaExamples.Accounting.UseAlratra(_sysArgs, alratra.Url, "packhouse", "wrong", archive, "400002")
+
+            Dim result = New DorleZa.DataExport.AlratraDataExport(_sysArgs).UploadData(Today.AddDays(-7), Today)
+
+            Assert.NotEqual(IMethodResult.MethodResultStatus.Complete, result.Result)
+            Assert.Contains("Login failed", result.ErrorMessage)
+            Assert.Empty(alratra.Files)
+        End Using
+    End Sub
+
 End Class

@@ -86,6 +86,144 @@ Public Module Accounting
         Return 0
     End Function
 
+    ''' <summary>
+    ''' bc-import url client-id secret company: puts two payment terms (14 days; 20th of next month) and a customer
+    ''' of posting group DOMESTIC on the Business Central stand-in, as its users would, then runs BCImport for
+    ''' payment terms and customers (a customer data mapping for DOMESTIC made first) and shows the rows it wrote.
+    ''' </summary>
+    Public Function BusinessCentralImportCommand(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        If args.Length < 4 Then
+            Console.Error.WriteLine("usage: bc-import url client-id secret company")
+            Return 2
+        End If
+        UseBusinessCentral(sysArgs, args(0), args(1), args(2), args(3))
+        Dim stamp As String = DateTime.Now.ToString("HHmmss")
+        PostToBusinessCentral(args(0), args(1), args(2), args(3), "paymentTerms",
+            New With {.code = "14D" & stamp, .description = "14 days", .dueDateCalculation = "14D"},
+            New With {.code = "20M" & stamp, .description = "20th of next month", .dueDateCalculation = "CM+20D"})
+        PostToBusinessCentral(args(0), args(1), args(2), args(3), "customers",
+            New With {.no = "C" & stamp, .name = "Harbour Fruit", .address = "12 Wharf Rd", .city = "Napier", .postCode = "4110",
+                      .countryRegionCode = "NZ", .email = "orders@harbour.test", .phoneNo = "06 835 0000", .customerPostingGroup = "DOMESTIC",
+                      .paymentTermsCode = "14D" & stamp, .blocked = ""})
+        MakeCustomerDataMapping(sysArgs, "DOMESTIC")
+
+        Dim import As New DorleZa.DataImport.BCImport(sysArgs) With {.TablesToImport = New List(Of String) From {"PaymentTerms", "Customer"}}
+        Dim failed As Boolean = False
+        AddHandler import.ImportError, Sub(m)
+                                           Console.Error.WriteLine("import error: " & m)
+                                           failed = True
+                                       End Sub
+        AddHandler import.ProgressChanged, Sub(p, m)
+                                               If Not String.IsNullOrEmpty(m) Then Console.Error.WriteLine("import: " & m)
+                                           End Sub
+        import.ImportMasterData()
+
+        For Each code In {"14D" & stamp, "20M" & stamp}
+            Dim terms As New PaymentTerms(sysArgs)
+            If terms.OpenRecordByPaymentTermsCode(code).Result <> IMethodResult.MethodResultStatus.Success Then failed = True : Continue For
+            Console.WriteLine("payment terms {0}: {1}, {2} days, from end of month {3}", code, terms.PaymentTermsText, terms.NumberOfDays, terms.FromEndOfMonth)
+        Next
+        Dim cust As New Customer(sysArgs)
+        If cust.OpenRecordByCustomerCode("C" & stamp).Result <> IMethodResult.MethodResultStatus.Success Then
+            Console.Error.WriteLine("customer C{0} was not imported", stamp)
+            Return 1
+        End If
+        Dim custTerms As New PaymentTerms(sysArgs)
+        custTerms.OpenRecord(cust.PaymentTermsId)
+        Console.WriteLine("customer {0}: {1}, entity {2}, e-mail {3}, payment terms {4}", cust.CustomerCode, cust.CustomerDescription,
+                          cust.Entity.EntityCode, cust.Email, custTerms.PaymentTermsCode)
+        Return If(failed, 1, 0)
+    End Function
+
+    ''' <summary>
+    ''' bc-packaging-receipts url client-id secret company: puts a packaging vendor (posting group PACKAGING), a
+    ''' consumable item and a goods receipt of two lines (two lots into facility WH{stamp}) on the Business Central
+    ''' stand-in, then runs PackagingReceiptImport and shows the supplier, material, receipt and inventory it wrote.
+    ''' </summary>
+    Public Function PackagingReceiptImportCommand(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        If args.Length < 4 Then
+            Console.Error.WriteLine("usage: bc-packaging-receipts url client-id secret company")
+            Return 2
+        End If
+        UseBusinessCentral(sysArgs, args(0), args(1), args(2), args(3))
+        Dim stamp As String = DateTime.Now.ToString("HHmmss")
+        MakePackagingReceiptsToImport(sysArgs, args(0), args(1), args(2), args(3), stamp)
+
+        Dim result As IMethodResult = New DorleZa.DataImport.BusinessCentral.PackagingReceiptImport(sysArgs, Nothing).Import().Result
+        If Not result.IsSuccessful Then
+            Console.Error.WriteLine("import failed: " & result.ErrorMessage)
+            Return 1
+        End If
+        Dim receipt As New PackagingMaterialReceipt(sysArgs)
+        Dim receiptArgs As New PackagingMaterialReceipt.FilterArguments
+        receiptArgs.PoNumber = "GRN" & stamp
+        Check(receipt.OpenRecordByFilterArguments(receiptArgs))
+        Dim supplier As New PackagingMaterialSupplier(sysArgs)
+        Check(supplier.OpenRecord(receipt.PackagingMaterialSupplierId))
+        Console.WriteLine("receipt {0} ({1}) from {2} {3} into facility {4}", receipt.PoNumber, receipt.ReceiptNumber, supplier.PackagingMaterialSupplierCode,
+                          supplier.PackagingMaterialSupplierDescription, receipt.FacilityId)
+        Dim lineArgs As New PackagingMaterialReceiptMaterial.FilterArguments
+        lineArgs.PackagingMaterialReceiptId = CInt(receipt.ID)
+        For Each line As DataRow In DirectCast(New PackagingMaterialReceiptMaterial(sysArgs).FetchListWithProperties(lineArgs, {"PackagingMaterialId", "BatchNumber", "Quantity"}), DataTable).Rows
+            Console.WriteLine("  material {0}, lot {1}: {2}", line("PackagingMaterialId"), line("BatchNumber"), line("Quantity"))
+        Next
+        Console.WriteLine("last receipt entry processed: {0}", Registry.AppReg(sysArgs).BcLastProcessedPackagingReceiptEntryNo)
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' The facility and vendor data mapping that a packaging receipt names, and the receipt's records on the stand-in;
+    ''' packaging is tracked by batch (the receipt's lots).
+    ''' </summary>
+    Public Sub MakePackagingReceiptsToImport(ByVal sysArgs As ISystemArguments, ByVal url As String, ByVal clientId As String, ByVal secret As String, ByVal company As String, ByVal stamp As String)
+        Registry.AppReg(sysArgs).TrackPackagingByBatchAndLocation = True
+        Check(New Facility(sysArgs) With {.FacilityCode = "WH" & stamp, .FacilityDescription = "Packaging store"}.SaveRecord())
+        Dim existing = New DataMapping(sysArgs).ListAsDataMappingsByDataMappingRecordTypeId(3, Date.Now)
+        If Not existing.Any(Function(x) x.PostingGroup = "PACKAGING") Then
+            Check(New DataMapping(sysArgs) With {.DataMappingRecordTypeId = 3, .PostingGroup = "PACKAGING"}.SaveRecord())
+        End If
+        PostToBusinessCentral(url, clientId, secret, company, "vendors",
+            New With {.no = "V" & stamp, .name = "Carton Makers", .vendorPostingGroup = "PACKAGING"})
+        PostToBusinessCentral(url, clientId, secret, company, "items",
+            New With {.no = "CTN" & stamp, .description = "Export carton 18kg", .baseUnitOfMeasure = "EA", .itemCategoryCode = "CONSUM"})
+        Dim entry As Integer = CInt(stamp)
+        PostToBusinessCentral(url, clientId, secret, company, "itemReceiptLines",
+            New With {.documentNumber = "GRN" & stamp, .entryNo = entry, .number = "CTN" & stamp, .description = "Carton", .locationCode = "WH" & stamp,
+                      .binCode = "A1", .unitOfMeasureCode = "EA", .unitCost = 1.2D, .quantity = 500D, .qtyPerUnitOfMeasure = 1D, .vendorNo = "V" & stamp,
+                      .lotNo = "L1", .receiptDate = Today.ToString("yyyy-MM-dd"), .itemCategoryCode = "CONSUM"},
+            New With {.documentNumber = "GRN" & stamp, .entryNo = entry + 1, .number = "CTN" & stamp, .description = "Carton", .locationCode = "WH" & stamp,
+                      .binCode = "A1", .unitOfMeasureCode = "EA", .unitCost = 1.2D, .quantity = 250D, .qtyPerUnitOfMeasure = 1D, .vendorNo = "V" & stamp,
+                      .lotNo = "L2", .receiptDate = Today.ToString("yyyy-MM-dd"), .itemCategoryCode = "CONSUM"})
+    End Sub
+
+    ''' <summary>A customer data mapping for a Business Central posting group, with an entity type and address type of its own.</summary>
+    Public Sub MakeCustomerDataMapping(ByVal sysArgs As ISystemArguments, ByVal postingGroup As String)
+        Dim existing = New DataMapping(sysArgs).ListAsDataMappingsByDataMappingRecordTypeId(2, Date.Now)
+        If existing.Any(Function(x) x.PostingGroup = postingGroup) Then Return
+        Dim entityType As New EntityType(sysArgs) With {.EntityTypeDescription = "Customer"}
+        Check(entityType.SaveRecord())
+        Dim addressType As New EntityAddressType(sysArgs) With {.EntityAddressTypeDescription = "Invoice"}
+        Check(addressType.SaveRecord())
+        Check(New DataMapping(sysArgs) With {.DataMappingRecordTypeId = 2, .PostingGroup = postingGroup, .EntityTypeId = CInt(entityType.ID),
+            .EntityAddressTypeId = CInt(addressType.ID), .InvoiceAddressTypeId = CInt(addressType.ID)}.SaveRecord())
+    End Sub
+
+    ''' <summary>Posts records to a company's set on the Business Central stand-in, signed in with the client's credentials.</summary>
+    Public Sub PostToBusinessCentral(ByVal url As String, ByVal clientId As String, ByVal secret As String, ByVal company As String, ByVal entitySet As String, ByVal ParamArray records() As Object)
+        Using client As New Net.Http.HttpClient()
+            Dim form As New Net.Http.FormUrlEncodedContent(New Dictionary(Of String, String) From {
+                {"client_id", clientId}, {"client_secret", secret}, {"grant_type", "client_credentials"}})
+            Dim tokenReply = client.PostAsync(url & "/token", form).Result
+            tokenReply.EnsureSuccessStatusCode()
+            Dim token = CStr(Newtonsoft.Json.Linq.JObject.Parse(tokenReply.Content.ReadAsStringAsync().Result)("access_token"))
+            client.DefaultRequestHeaders.Add("Authorization", "Bearer " & token)
+            For Each record In records
+                Dim body As New Net.Http.StringContent(Newtonsoft.Json.JsonConvert.SerializeObject(record), Text.Encoding.UTF8, "application/json")
+                client.PostAsync($"{url}/api/v2.0/companies(name ='{company}')/{entitySet}", body).Result.EnsureSuccessStatusCode()
+            Next
+        End Using
+    End Sub
+
 #End Region
 
     ''' <summary>The sales invoice lines of one invoice as the accounting export screen lists them (TypeId 1).</summary>
@@ -141,6 +279,62 @@ Public Module Accounting
         Next
         Return CInt(inv.ID)
     End Function
+
+#End Region
+
+#Region " ALRATRA "
+
+    ''' <summary>
+    ''' alratra-upload url user password archive-folder: the settings and records of UseAlratra; AlratraDataExport's
+    ''' UploadData for this week then writes the trays file to the archive folder and uploads it to the ALRATRA upload
+    ''' stand-in (stubs/AlratraUpload) at url. No packs are made here, so the file holds its header line only.
+    ''' </summary>
+    Public Function AlratraUploadCommand(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        If args.Length < 4 Then
+            Console.Error.WriteLine("usage: alratra-upload url user password archive-folder")
+            Return 2
+        End If
+        UseAlratra(sysArgs, args(0), args(1), args(2), args(3), DateTime.Now.ToString("HHmmss"))
+
+        Dim export As New AlratraDataExport(sysArgs)
+        AddHandler export.ReportProgress, Sub(p, m) Console.Write(m)
+        Dim result As IMethodResult = export.UploadData(Today.AddDays(-7), Today.AddDays(1))
+        If result.Result <> IMethodResult.MethodResultStatus.Complete Then
+            Console.Error.WriteLine("upload failed: " & result.ErrorMessage)
+            Return 1
+        End If
+        Console.WriteLine("uploaded to " & args(0))
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' A packer, its packhouse and this season (one made, ALRATRA season "A{yy}", unless one holds today), set as the
+    ''' export's packer and season, and
+    ''' the ALRATRA settings that the export reads.
+    ''' </summary>
+    Public Sub UseAlratra(ByVal sysArgs As ISystemArguments, ByVal url As String, ByVal user As String, ByVal password As String, ByVal archiveFolder As String, ByVal stamp As String)
+        Dim packer As New Packer(sysArgs) With {.PackerCode = "PK" & stamp, .PackerDescription = "Packhouse", .PackerPackingCode = CStr(10 + CInt(stamp.Substring(4)) Mod 90),
+            .NextUniquePackNumber = 1, .NextUniquePalletNumber = 1, .BatchCreationRuleId = BatchCreationRule.BatchCreationRuleIndex.BatchPerPlanting}
+        Check(packer.SaveRecord())
+        Check(New Facility(sysArgs) With {.FacilityCode = "PH" & stamp, .FacilityDescription = "Packhouse", .PackerId = CInt(packer.ID)}.SaveRecord())
+        Dim season As New Season(sysArgs)
+        Dim current As New Season.FilterArguments
+        current.StartDate("<=") = Today
+        current.EndDate(">=") = Today
+        If season.OpenRecordByFilterArguments(current).Result <> IMethodResult.MethodResultStatus.Success Then
+            season = New Season(sysArgs) With {.SeasonCode = "S" & stamp, .AlratraSeason = "A" & Today.ToString("yy"), .StartDate = Today.AddDays(-30), .EndDate = Today.AddDays(30)}
+            Check(season.SaveRecord())
+        End If
+        IO.Directory.CreateDirectory(archiveFolder)
+        With Registry.AppReg(sysArgs)
+            .AlratraWebserviceUrl = url
+            .AlratraUserName = user
+            .AlratraPassword = password
+            .AlratraArchiveFolder = archiveFolder
+            .AlratraExportPackerId = CInt(packer.ID)
+            .AlratraSeasonId = CInt(season.ID)
+        End With
+    End Sub
 
 #End Region
 

@@ -41,7 +41,10 @@ Public Module Program
         {"banking-export", AddressOf ExportExamples.BankingExport},
         {"payroll-export", AddressOf ExportExamples.PayrollExport},
         {"despatch-edi-export", AddressOf ExportExamples.DespatchEdiExport},
-        {"accounting-export", AddressOf ExportExamples.AccountingExport}
+        {"accounting-export", AddressOf ExportExamples.AccountingExport},
+        {"bc-import", AddressOf Accounting.BusinessCentralImportCommand},
+        {"bc-packaging-receipts", AddressOf Accounting.PackagingReceiptImportCommand},
+        {"alratra-upload", AddressOf Accounting.AlratraUploadCommand}
     }
 
     Public Function Main(ByVal args() As String) As Integer

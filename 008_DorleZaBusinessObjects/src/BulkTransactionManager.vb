@@ -85,7 +85,7 @@ Public Class BulkTransactionManager
         If bulkTransType <> BulkTransactionType.Insert Then Return BulkInsert(baseBusinessClasses, bulkTransType)
 
         _busObjHelper = New BusinessObjectHelper(_sysArgs, baseBusinessClasses.FirstOrDefault.ClassNameAsWords.Replace(" ", ""))
-        Dim dt = CType(_busObjHelper.DynamicFunction("GetDatatableForBulkInsert", New Type() {}, BindingFlags.Instance Or BindingFlags.Public, New Object() {}), DataTable)
+        Dim dt = CType(_busObjHelper.DynamicFunction("GetDataTableForBulkInsert", New Type() {}, BindingFlags.Instance Or BindingFlags.Public, New Object() {}), DataTable)
         Dim validateErrors As List(Of IValidateRecordResult)
         For Each busObj As IBulkTransactionClass In baseBusinessClasses
             ' The first record that fails validation ends the call with its errors, before

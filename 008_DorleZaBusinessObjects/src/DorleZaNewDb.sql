@@ -5093,3 +5093,22 @@ FROM dbo.Pack pk
   LEFT JOIN dbo.SubVariety sv ON sv.SubVarietyId = pl.SubVarietyId
   LEFT JOIN dbo.PackrunQCLot q ON q.PackrunQCLotId = pk.PackrunQcLotId;
 GO
+-- i18 tipping (TipBin, TipPartBin, Pallet.TipPalletsToPackrun): the packs of a bin with its pallet's fields
+CREATE VIEW [dbo].[vw_PalletTipData] AS
+SELECT pr.InwardsProduct, g.IsRegrade, pa.PalletStatusId, pa.PalletTypeId, pa.PalletNumber, pa.PalletId, pa.FullPalletNumber,
+  pa.FacilityId, pa.SortOrder, pa.AllocatedPackrunId, pa.InwardsReceiptId, pk.PackID, pk.PackNumber, pk.PackedOnDate,
+  pk.BestBeforeDate, pk.PackStatusID, pk.ProductID AS PackProductId, pk.PackJobID, pk.PlantingID, pk.PackedOrderLineID,
+  pk.WriteOffValue, pk.Reprint, pk.Contract, pk.FacilityId AS PackFacility, pk.Weight, pk.BatchId, pk.DisplayUntilDate,
+  pk.ReasonForLossID, sm.SupplierId, pr.VarietyId, v.VarietyDescription, pr.ProduceId, pd.ProduceDescription, pa.ProductId,
+  pk.HarvestDate, j.PackrunID, s.SupplierDescription, pk.FairTrade
+FROM dbo.Pallet pa
+  JOIN dbo.Pack pk ON pk.PalletID = pa.PalletId
+  LEFT JOIN dbo.Product pr ON pr.ProductId = pk.ProductID
+  LEFT JOIN dbo.Grade g ON g.GradeId = pr.GradeId
+  LEFT JOIN dbo.Variety v ON v.VarietyId = pr.VarietyId
+  LEFT JOIN dbo.Produce pd ON pd.ProduceId = pr.ProduceId
+  LEFT JOIN dbo.PackJob j ON j.PackJobID = pk.PackJobID
+  LEFT JOIN dbo.Planting pl ON pl.PlantingId = pk.PlantingID
+  LEFT JOIN dbo.SupplierModule sm ON sm.SupplierModuleId = pl.SupplierModuleId
+  LEFT JOIN dbo.Supplier s ON s.SupplierId = sm.SupplierId;
+GO

@@ -63,6 +63,23 @@ Partial Public Class HostedServiceTests
         Assert.NotEmpty(errMsg)
     End Sub
 
+    <Fact>
+    Public Sub TippingRefusesABinAlreadyTippedAndAnUnknownBin()
+        Dim job As PackJob = NewPackJob()
+        Dim allowMixed As Boolean, binId As Integer
+        Dim bin As String = _host.Service.CreateNewPallet(allowMixed, binId, "scale1", -1, _host.FacilityId)
+        ' A pack on the bin, and the bin tipped.
+        Dim errMsg As String = ""
+        HostedServiceFixture.Succeeded(New Pack(_host.App.SysArgs) With {.PalletId = binId}.CreatePacks(job, errMsg, Nothing, PackStatus.PackStatusIndex.Labelled))
+        Dim pallet As New Pallet(_host.App.SysArgs)
+        HostedServiceFixture.Succeeded(pallet.OpenRecord(binId))
+        pallet.PalletStatusId = PalletStatus.PalletStatusIndex.Tipped
+        HostedServiceFixture.Succeeded(pallet.SaveRecord())
+
+        Assert.StartsWith($"Pallet {bin} is not in store.", _host.Service.TipBin(bin, job.PackrunId, 0D, False, "scale1"))
+        Assert.Equal("No packs on the selected pallet/bin(s) found for tipping", _host.Service.TipBin("NOBIN1", job.PackrunId, 0D, False, "scale1"))
+    End Sub
+
     ''' <summary>A pack job on a packrun of the facility, packing a product.</summary>
     Private Function NewPackJob() As PackJob
         Dim args = _host.App.SysArgs

@@ -203,12 +203,14 @@ Public Class DorleZaConstants
     ''' values and a "TTnn_" member is nn; for the other members no code states the stored id, so they are numbered
     ''' from 100 and members spelt alike (Dispatch/Despatch, with or without "_") share one value. CreatePallet and
     ''' CreatePacks, which Pallet.CreateNewPallet and Pack's receipting use, are the NewPallet and NewPack that
-    ''' TransactionManager.Process handles; so is Add_Pack, which Pack.CreatePacks and CopyPack use.
+    ''' TransactionManager.Process handles; so is Add_Pack, which Pack.CreatePacks and CopyPack use. AddToReworkRun
+    ''' (Pack.AddPackToReworkRun) is the ReworkPack that Process_ReworkPack checks for, and PalletReworkPallet, which
+    ''' Process sends to that handler, is ReworkPack too.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
         Add_Pack = NewPack
-        AddToReworkRun = 102
+        AddToReworkRun = ReworkPack
         AdjustmentPackagingRunPackagingMaterial = 103
         AdjustmentSalesMaterial = 104
         AdjustPack = 105
@@ -430,7 +432,7 @@ Public Class DorleZaConstants
         PalletQualityInspectionDeletion = 302
         PalletReceipt = 303
         PalletReturnToHost = 304
-        PalletReworkPallet = 305
+        PalletReworkPallet = ReworkPack
         PalletReworkTreatment = 306
         PalletTemperatureChange = 307
         PalletTipped = 308

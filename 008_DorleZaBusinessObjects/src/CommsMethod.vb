@@ -1441,7 +1441,7 @@ Public Class CommsMethod
     Standard
     EvdaNia
     DraraVio
-    StarNet = 4 ' value not given by any caller
+    StarNet = EvdaNia ' the Evdania batch print service (StarNetPrintingService), which LabelGenerator asks for by 2
     TCPIPNetwork = 5 ' value not given by any caller
 
   End Enum

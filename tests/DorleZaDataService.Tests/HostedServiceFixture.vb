@@ -6,7 +6,8 @@ Imports Torvovia.Interfaces
 ''' <summary>
 ''' One hosted data service for the tests of a class: a new catalog given the Core and DorleZa tables, a copy of
 ''' the service's web site whose Web.config's "Primary" names that catalog, started by scripts/start-service on
-''' the ports of SERVICE_PORT and SERVICE_FCGI_PORT (defaults 8080 and 9000), and stopped at the end.
+''' the ports of SERVICE_PORT and SERVICE_FCGI_PORT (defaults 8080 and 9000), and stopped at the end; and the
+''' stations' TCP label printer, the stand-in (stubs/LabelPrinter) on a free port, writing its jobs to LabelFolder.
 ''' </summary>
 Public Class HostedServiceFixture
     Implements IDisposable
@@ -17,6 +18,9 @@ Public Class HostedServiceFixture
     Public ReadOnly Url As String = $"http://127.0.0.1:{If(Environment.GetEnvironmentVariable("SERVICE_PORT"), "8080")}/"
     Public ReadOnly Service As DorleZaDataService.IPrintingService
     Public ReadOnly FacilityId As Integer
+    Public ReadOnly LabelFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), $"{Catalog}labels")
+    Public ReadOnly LabelPrinterPort As Integer
+    Private ReadOnly _labelPrinter As Process
     Private ReadOnly _site As String = IO.Path.Combine(IO.Path.GetTempPath(), Catalog)
 
     Public Sub New()
@@ -25,6 +29,8 @@ Public Class HostedServiceFixture
         If installed.Result <> IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException(installed.ErrorMessage)
         DorleZa.ApplicationLogic.NotificationHandlers.NotificationRegistry.Register(App)
         App.SysArgs.AppUserId = 1
+        ' Rows that the service writes are read here as the service reads them, without the session cache.
+        Application.SessionCache.DisableCache(App.SysArgs)
         ' A facility whose packer numbers its pallets and packs, the user's default facility.
         Dim packer As New Packer(App.SysArgs) With {.PackerCode = "P1", .PackerDescription = "Line One", .PackerPackingCode = "12",
             .NextUniquePackNumber = 1, .NextUniquePalletNumber = 1, .BatchCreationRuleId = BatchCreationRule.BatchCreationRuleIndex.BatchPerPlanting}
@@ -33,6 +39,17 @@ Public Class HostedServiceFixture
         Succeeded(site.SaveRecord())
         FacilityId = CInt(site.ID)
         Registry.UserReg(App.SysArgs).UserDefaultFacilityId = FacilityId
+        ' The label printer, and the settings that send pack labels to it as a StarNet batch print service.
+        Dim free As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        free.Start()
+        LabelPrinterPort = CType(free.LocalEndpoint, Net.IPEndPoint).Port
+        free.Stop()
+        IO.Directory.CreateDirectory(LabelFolder)
+        Dim exe As String = IO.Path.Combine(Root, "stubs", "LabelPrinter", "bin", "Debug", "net48", "LabelPrinterStandIn.exe")
+        _labelPrinter = Process.Start(New ProcessStartInfo("mono", $"""{exe}"" 127.0.0.1:{LabelPrinterPort} ""{LabelFolder}""") With {.UseShellExecute = False})
+        Registry.AppReg(App.SysArgs).EnableTcpIpPrinting = True
+        Registry.ComputerReg(App.SysArgs).BatchPrintServiceIpAddress = "127.0.0.1"
+        Registry.ComputerReg(App.SysArgs).BatchPrintServicePort = LabelPrinterPort.ToString()
         ' The site as it stands, but for the catalog its Web.config names.
         Dim src As String = IO.Path.Combine(Root, "017_DorleZaDataService", "src")
         IO.Directory.CreateDirectory(_site)
@@ -60,6 +77,9 @@ Public Class HostedServiceFixture
     Public Sub Dispose() Implements IDisposable.Dispose
         Process.Start("bash", $"-c ""kill $(cat '{Root}/logs/service/fastcgi.pid' '{Root}/logs/service/nginx.pid')""").WaitForExit()
         IO.Directory.Delete(_site, True)
+        _labelPrinter.Kill()
+        _labelPrinter.WaitForExit()
+        If IO.Directory.Exists(LabelFolder) Then IO.Directory.Delete(LabelFolder, True)
     End Sub
 
     Private Shared Function SourceFolder(<Runtime.CompilerServices.CallerFilePath> Optional path As String = "") As String

@@ -50,15 +50,35 @@ Partial Public Class HostedServiceTests
     End Sub
 
     <Fact>
-    Public Sub LabelPrintingMakesThePacksOfAPrintJobAndRefusesAnUnknownStation()
-        Dim job As PackJob = NewPackJob()
-        Dim area As New PrintingStationArea(_host.App.SysArgs) With {.PrintingStationAreaName = "Outlet 1", .PrinterId = -1}
+    Public Sub LabelPrintingMakesThePacksOfAPrintJobAndSendsTheirLabelsToTheStationsPrinter()
+        Dim args = _host.App.SysArgs
+        Dim printer As New Printer(args) With {.PrinterCode = "LP1", .PrinterDescription = "Outlet 1 labels", .NetworkShare = "",
+            .PrinterTypeId = PrinterType.PrinterTypeIndex.iStar_Local, .EvdaniaId = "1", .IpAddress = "127.0.0.1", .Port = _host.LabelPrinterPort}
+        HostedServiceFixture.Succeeded(printer.SaveRecord())
+        Dim template As New FixedLabelTemplate(args) With {.FixedLabelTemplateDescription = "Carton", .EvdaniaLabelId = "7"}
+        HostedServiceFixture.Succeeded(template.SaveRecord())
+        Dim labelType As New LabelType(args) With {.LabelTypeDescription = "Carton", .FixedLabel = True, .FixedLabelTemplateId = CInt(template.ID)}
+        HostedServiceFixture.Succeeded(labelType.SaveRecord())
+        Dim job As PackJob = NewPackJob(CInt(labelType.ID))
+        Dim area As New PrintingStationArea(args) With {.PrintingStationAreaName = "Outlet 1", .PrinterId = CInt(printer.ID)}
         HostedServiceFixture.Succeeded(area.SaveRecord())
+
         Dim errMsg As String = ""
         Assert.True(_host.Service.RequestPrintJob(CInt(area.ID), CInt(job.ID), 1, errMsg, 2, 0D), errMsg)
-        Dim packs = New Pack(_host.App.SysArgs).ListAsPacks(New Pack.FilterArguments With {.PackJobId = CInt(job.ID)})
+        Dim packs = New Pack(args).ListAsPacks(New Pack.FilterArguments With {.PackJobId = CInt(job.ID)})
         Assert.Equal(2, packs.Count)
         Assert.All(packs, Sub(p) Assert.Equal(job.ProductId, p.ProductId))
+        ' The labels go out on a background task after the answer, one StarNet job a pack: the printer's
+        ' number, an online label, the label template; no field values, since nothing fills the labels'
+        ' FormattedLabelData that StarNetPrintingService sends.
+        For wait As Integer = 1 To 60
+            If IO.Directory.GetFiles(_host.LabelFolder).Length >= packs.Count Then Exit For
+            Threading.Thread.Sleep(500)
+        Next
+        Dim sent As String() = IO.Directory.GetFiles(_host.LabelFolder).Select(Function(f) IO.File.ReadAllText(f)).ToArray()
+        Assert.Equal(packs.Count, sent.Length)
+        Assert.All(sent, Sub(label) Assert.Equal(ChrW(2) & $"1|1|{template.ID}|||" & ChrW(3), label))
+
         Assert.False(_host.Service.RequestPrintJob(999999, CInt(job.ID), 1, errMsg, 1, 0D))
         Assert.NotEmpty(errMsg)
     End Sub
@@ -81,7 +101,7 @@ Partial Public Class HostedServiceTests
     End Sub
 
     ''' <summary>A pack job on a packrun of the facility, packing a product.</summary>
-    Private Function NewPackJob() As PackJob
+    Private Function NewPackJob(Optional labelTypeId As Integer = -1) As PackJob
         Dim args = _host.App.SysArgs
         Dim group As New ProductGroup(args) With {.ProductGroupCode = $"G{Guid.NewGuid().ToString("N").Substring(0, 6)}", .DescriptionField = "Apples"}
         HostedServiceFixture.Succeeded(group.SaveRecord())
@@ -92,7 +112,7 @@ Partial Public Class HostedServiceTests
         HostedServiceFixture.Succeeded(payRun.SaveRecord())
         Dim run As New Packrun(args) With {.FacilityId = _host.FacilityId, .PaymentRunId = CInt(payRun.ID)}
         HostedServiceFixture.Succeeded(run.SaveRecord())
-        Dim job As New PackJob(args) With {.PackrunId = CInt(run.ID), .ProductId = CInt(product.ID), .PackedOnDate = Today, .BestBeforeDate = Today.AddDays(30), .DisplayUntilDate = Today.AddDays(30)}
+        Dim job As New PackJob(args) With {.PackrunId = CInt(run.ID), .ProductId = CInt(product.ID), .PackedOnDate = Today, .BestBeforeDate = Today.AddDays(30), .DisplayUntilDate = Today.AddDays(30), .LabelTypeId = labelTypeId}
         HostedServiceFixture.Succeeded(job.SaveRecord())
         Return job
     End Function

@@ -205,7 +205,8 @@ Public Class DorleZaConstants
     ''' CreatePacks, which Pallet.CreateNewPallet and Pack's receipting use, are the NewPallet and NewPack that
     ''' TransactionManager.Process handles; so is Add_Pack, which Pack.CreatePacks and CopyPack use. AddToReworkRun
     ''' (Pack.AddPackToReworkRun) is the ReworkPack that Process_ReworkPack checks for, and PalletReworkPallet, which
-    ''' Process sends to that handler, is ReworkPack too.
+    ''' Process sends to that handler, is ReworkPack too. PalletsRework (Pallet.ReworkPallet) is the PalletTypeRework that
+    ''' Process handles.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -574,7 +575,7 @@ Public Class DorleZaConstants
         FromWashing = 429
         FromWashingReversed = 430
         PackagingAdjusted = 431
-        PalletsRework = 432
+        PalletsRework = PalletTypeRework
         Pick = 433
         PickDiscarded = 434
         PickReversed = 435

@@ -8,7 +8,7 @@ Imports Xunit
 Partial Public Class HostedServiceTests
 
     <Fact>
-    Public Sub PalletisingCreatesAPalletAndRefusesAnUnknownPalletNumber()
+    Public Sub PalletisingCreatesAPalletChangesItsTypeAndRefusesAnUnknownNumberOrType()
         Dim allowMixed As Boolean, palletId As Integer
         Dim number As String = _host.Service.CreateNewPallet(allowMixed, palletId, "station1", -1, _host.FacilityId)
         Dim pallet As New Pallet(_host.App.SysArgs)
@@ -21,6 +21,15 @@ Partial Public Class HostedServiceTests
         Assert.Equal(palletId, foundId)
         Assert.Equal("False", _host.Service.GetScannedPallet("999999999", allowMixed, errMsg, packs, foundId))
         Assert.StartsWith("Error fetching pallet:", errMsg)
+
+        ' Its pallet type changed by code, and an unknown code refused.
+        Dim bins As New PalletType(_host.App.SysArgs) With {.PalletTypeCode = "B1", .PalletTypeDescription = "Bulk bin"}
+        HostedServiceFixture.Succeeded(bins.SaveRecord())
+        Assert.True(_host.Service.UpdatePalletType(number, "B1", errMsg), errMsg)
+        HostedServiceFixture.Succeeded(pallet.OpenRecord(palletId))
+        Assert.Equal(CInt(bins.ID), pallet.PalletTypeId)
+        Assert.False(_host.Service.UpdatePalletType(number, "NOTYPE", errMsg))
+        Assert.NotEmpty(errMsg)
     End Sub
 
     <Fact>

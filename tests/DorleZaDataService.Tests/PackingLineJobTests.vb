@@ -33,7 +33,7 @@ Partial Public Class HostedServiceTests
     End Sub
 
     <Fact>
-    Public Sub BinReceiptingCreatesAReceiptWithTheNextReceiptNumber()
+    Public Sub BinReceiptingCreatesAReceiptWithTheNextReceiptNumberAndRefusesOneWithoutSupplier()
         Registry.AppReg(_host.App.SysArgs).NextReceiptNumber = "500"
         Dim grower As New Supplier(_host.App.SysArgs) With {.SupplierCode = "G1", .DescriptionField = "Grower One"}
         HostedServiceFixture.Succeeded(grower.SaveRecord())
@@ -46,6 +46,8 @@ Partial Public Class HostedServiceTests
         Assert.Equal("TRK1", receipt.Truck)
         Assert.Equal("L77", receipt.ExternalLoadRef)
         Assert.Equal("501", Registry.AppReg(_host.App.SysArgs).NextReceiptNumber.ToString())
+        Assert.Equal("Could not create Inwards Receipt: Supplier must be specified for receipt type 'From Supplier'.",
+            _host.Service.CreateNewReceipt(receiptId, -1, Today, receiptNumber, _host.FacilityId, "", "", "", -1, -1, -1, Today, True))
     End Sub
 
     <Fact>

@@ -214,11 +214,15 @@ Public Class DorleZaConstants
     ''' ReturnInwardsPalletTransaction and ReturnInwardsPackTransaction that return them.
     ''' Add_Pack, which Pack.CreatePacks and CopyPack use, is NewPack too.
     ''' Locate, which Pallet.ApplyPalletLocation uses, is LocatePallet; NewPallet is TransType's PalletCreation, whose details the pallet enquiry (TransHeader.GetOutwardsTransDetailsDatasource) reads.
+    ''' AddToReworkRun
+    ''' (Pack.AddPackToReworkRun) is the ReworkPack that Process_ReworkPack checks for, and PalletReworkPallet, which
+    ''' Process sends to that handler, is ReworkPack too. PalletsRework (Pallet.ReworkPallet) is the PalletTypeRework that
+    ''' Process handles.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
         Add_Pack = NewPack
-        AddToReworkRun = 102
+        AddToReworkRun = ReworkPack
         AdjustmentPackagingRunPackagingMaterial = 103
         AdjustmentSalesMaterial = 104
         AdjustPack = 105
@@ -440,7 +444,7 @@ Public Class DorleZaConstants
         PalletQualityInspectionDeletion = 302
         PalletReceipt = 303
         PalletReturnToHost = 304
-        PalletReworkPallet = 305
+        PalletReworkPallet = ReworkPack
         PalletReworkTreatment = 306
         PalletTemperatureChange = 307
         PalletTipped = 308
@@ -582,7 +586,7 @@ Public Class DorleZaConstants
         FromWashing = 429
         FromWashingReversed = 430
         PackagingAdjusted = 431
-        PalletsRework = 432
+        PalletsRework = PalletTypeRework
         Pick = 433
         PickDiscarded = 434
         PickReversed = 435

@@ -5436,3 +5436,22 @@ WHERE p.[DeletedDate] = '20991231'
 GROUP BY sup.[SupplierCode], gm.[Code], CAST(p.[PackedOnDate] AS DATE), ps.[ProductSizeCode], g.[Tag], pk.[PackerCode], pk.[PackerId],
   pr.[ProduceId], v.[VarietyCode], g.[ALRATRACode], pr.[InwardsProduct], s.[AlratraSeason], ISNULL(g.[SendAsKgsToALRATRA], 0), s.[SeasonId];
 GO
+-- i18 tipping (TipBin, TipPartBin, Pallet.TipPalletsToPackrun): the packs of a bin with its pallet's fields
+CREATE VIEW [dbo].[vw_PalletTipData] AS
+SELECT pr.InwardsProduct, g.IsRegrade, pa.PalletStatusId, pa.PalletTypeId, pa.PalletNumber, pa.PalletId, pa.FullPalletNumber,
+  pa.FacilityId, pa.SortOrder, pa.AllocatedPackrunId, pa.InwardsReceiptId, pk.PackID, pk.PackNumber, pk.PackedOnDate,
+  pk.BestBeforeDate, pk.PackStatusID, pk.ProductID AS PackProductId, pk.PackJobID, pk.PlantingID, pk.PackedOrderLineID,
+  pk.WriteOffValue, pk.Reprint, pk.Contract, pk.FacilityId AS PackFacility, pk.Weight, pk.BatchId, pk.DisplayUntilDate,
+  pk.ReasonForLossID, sm.SupplierId, pr.VarietyId, v.VarietyDescription, pr.ProduceId, pd.ProduceDescription, pa.ProductId,
+  pk.HarvestDate, j.PackrunID, s.SupplierDescription, pk.FairTrade
+FROM dbo.Pallet pa
+  JOIN dbo.Pack pk ON pk.PalletID = pa.PalletId
+  LEFT JOIN dbo.Product pr ON pr.ProductId = pk.ProductID
+  LEFT JOIN dbo.Grade g ON g.GradeId = pr.GradeId
+  LEFT JOIN dbo.Variety v ON v.VarietyId = pr.VarietyId
+  LEFT JOIN dbo.Produce pd ON pd.ProduceId = pr.ProduceId
+  LEFT JOIN dbo.PackJob j ON j.PackJobID = pk.PackJobID
+  LEFT JOIN dbo.Planting pl ON pl.PlantingId = pk.PlantingID
+  LEFT JOIN dbo.SupplierModule sm ON sm.SupplierModuleId = pl.SupplierModuleId
+  LEFT JOIN dbo.Supplier s ON s.SupplierId = sm.SupplierId;
+GO

@@ -1,7 +1,7 @@
 // Stands in for a network label printer (a Datamax on the packing line, as 008's DataMaxPrinter drives it):
 // LabelPrinter <address:port> <folder> listens on the address and writes each job it receives, the bytes of
-// one connection, to a new file in the folder (label-0001.txt, ...). A status poll (SOH "A" CR) is answered
-// "NNNNNNNN" CR (no flag set: ready) and is not part of the job.
+// one connection until it closes or falls silent for half a second, to a new file in the folder (label-0001.txt,
+// ...). A status poll (SOH "A" CR) is answered "NNNNNNNN" CR (no flag set: ready) and is not part of the job.
 using System;
 using System.IO;
 using System.Net;
@@ -40,34 +40,41 @@ namespace LabelPrinter
             using (client)
             using (var stream = client.GetStream())
             {
+                client.ReceiveTimeout = 500;
                 var buffer = new byte[4096];
-                int n;
-                try
+                while (true)
                 {
-                    while ((n = stream.Read(buffer, 0, buffer.Length)) > 0)
+                    int n;
+                    try { n = stream.Read(buffer, 0, buffer.Length); }
+                    catch (IOException) { n = -1; } // silent for half a second, or closed by the sender
+                    if (n <= 0)
                     {
-                        for (var i = 0; i < n; i++)
+                        Write(job, folder);
+                        if (n == 0 || !client.Connected) return;
+                        continue;
+                    }
+                    for (var i = 0; i < n; i++)
+                    {
+                        if (buffer[i] == 1 && i + 2 < n && buffer[i + 1] == (byte)'A' && buffer[i + 2] == 13)
                         {
-                            if (buffer[i] == 1 && i + 2 < n && buffer[i + 1] == (byte)'A' && buffer[i + 2] == 13)
-                            {
-                                stream.Write(new byte[] { 78, 78, 78, 78, 78, 78, 78, 78, 13 }, 0, 9);
-                                i += 2;
-                            }
-                            else
-                            {
-                                job.WriteByte(buffer[i]);
-                            }
+                            stream.Write(new byte[] { 78, 78, 78, 78, 78, 78, 78, 78, 13 }, 0, 9);
+                            i += 2;
+                        }
+                        else
+                        {
+                            job.WriteByte(buffer[i]);
                         }
                     }
                 }
-                catch (IOException)
-                {
-                    // the sender closed the connection
-                }
             }
+        }
+
+        private static void Write(MemoryStream job, string folder)
+        {
             if (job.Length == 0) return;
             var file = Path.Combine(folder, string.Format("label-{0:0000}.txt", Interlocked.Increment(ref _jobs)));
             File.WriteAllBytes(file, job.ToArray());
+            job.SetLength(0);
             Console.WriteLine("job written to " + file);
         }
     }

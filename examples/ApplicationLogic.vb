@@ -275,6 +275,92 @@ Public Module ApplicationLogicExamples
 
 #End Region
 
+#Region "Costs"
+
+    ''' <summary>
+    ''' despatch-costs: a despatch (as for sales-invoice) with a per-unit-sold sundry cost has its cost quantities
+    ''' recalculated (OperationalCostCalculator.RecalculateDespatchOperationalCostByDespatchIds).
+    ''' </summary>
+    Public Function DespatchCosts(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim despatchId As Integer = MakeSalesDespatch(sysArgs, True)
+        Save(New DespatchSundryCost(sysArgs) With {.DespatchId = despatchId, .SundryCostTypeId = MakeSundryCostType(sysArgs, ChargeMethod.ChargeMethodIndex.PerUnitSold), .Amount = 0.3D, .Quantity = 1D})
+        Dim result As IMethodResult = New DorleZa.ApplicationLogic.Costs.OperationalCostCalculator(sysArgs).RecalculateDespatchOperationalCostByDespatchIds(New List(Of Integer) From {despatchId})
+        PrintRows(sysArgs, "DespatchSundryCost", "SELECT DespatchSundryCostId, SundryCostTypeId, Amount, Quantity FROM DespatchSundryCost WHERE DespatchID = @id", despatchId)
+        Return Outcome("RecalculateDespatchOperationalCostByDespatchIds", result)
+    End Function
+
+    ''' <summary>
+    ''' packrun-costs: a packrun with a per-unit-packed operational cost has its quantities recalculated
+    ''' (OperationalCostCalculator.RecalculatePackrunOperationalCostsByPackrunIds).
+    ''' </summary>
+    Public Function PackrunCosts(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim run As New PaymentRun(sysArgs) With {.PaymentRunNumber = "PR" & NextStamp()}
+        Save(run)
+        Dim packrun As New Packrun(sysArgs) With {.FacilityId = MakeFacility(sysArgs), .PaymentRunId = CInt(run.ID)}
+        Save(packrun)
+        Save(New PackrunOperationalCost(sysArgs) With {.PackrunId = CInt(packrun.ID), .SundryCostTypeId = MakeSundryCostType(sysArgs, ChargeMethod.ChargeMethodIndex.PerUnitPacked), .Rate = 0.2D})
+        Dim result As IMethodResult = New DorleZa.ApplicationLogic.Costs.OperationalCostCalculator(sysArgs).RecalculatePackrunOperationalCostsByPackrunIds(New List(Of Integer) From {CInt(packrun.ID)})
+        PrintRows(sysArgs, "PackrunOperationalCost", "SELECT PackrunOperationalCostId, SundryCostTypeId, Rate, Quantity FROM PackrunOperationalCost WHERE PackrunId = @id", CInt(packrun.ID))
+        Return Outcome("RecalculatePackrunOperationalCostsByPackrunIds", result)
+    End Function
+
+    ''' <summary>
+    ''' purchase-order-costs: a purchase order on a grower's receipt, the grower having a cost template of one line (a flat
+    ''' charge of one, quantity given by hand), gets the template's cost lines (CostTemplateHelper.ApplyDefaultTemplatesToPurchaseOrder).
+    ''' </summary>
+    Public Function PurchaseOrderCosts(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim packIds As New List(Of Integer)
+        Dim facilityId, receiptId As Integer
+        MakeInstorePallet(sysArgs, packIds, facilityId, receiptId)
+        Dim receipt As New InwardsReceipt(sysArgs)
+        receipt.OpenRecord(receiptId).ThrowIfError()
+        Dim template As New OperationalCostTemplate(sysArgs) With {.OperationalCostTemplateCode = "CT" & NextStamp(), .OperationalCostTemplateDescription = "Grower costs"}
+        Save(template)
+        Save(New OperationalCostTemplateLine(sysArgs) With {.OperationalCostTemplateId = CInt(template.ID), .SundryCostTypeId = MakeSundryCostType(sysArgs, ChargeMethod.ChargeMethodIndex.FlatCharge, True), .Rate = 15D, .Quantity = 1D})
+        Save(New SupplierCostsTemplates(sysArgs) With {.SupplierId = receipt.SupplierId, .OperationalCostTemplateId = CInt(template.ID)})
+        Dim order As New PurchaseOrder(sysArgs) With {.InwardsReceiptId = receiptId, .PurchaseOrderNumber = "PO" & NextStamp(), .ExchangeRate = 1D, .InvoiceDate = DateTime.Today}
+        Save(order)
+        Dim result As IMethodResult = DorleZa.ApplicationLogic.Costs.CostTemplateHelper.ApplyDefaultTemplatesToPurchaseOrder(sysArgs, CInt(order.ID), False)
+        PrintRows(sysArgs, "PurchaseOrderSundryCost", "SELECT PurchaseOrderSundryCostId, SundryCostTypeId, Quantity, PricePerUnit FROM PurchaseOrderSundryCost WHERE PurchaseOrderId = @id", CInt(order.ID))
+        Return Outcome("ApplyDefaultTemplatesToPurchaseOrder", result)
+    End Function
+
+    ''' <summary>
+    ''' fob-costs: an order (as for sales-invoice) whose despatch has a percentage-of-sales cost gets the cost stored per
+    ''' pallet line of its sales (FobCalculator.ProcessBatch for the order).
+    ''' </summary>
+    Public Function FobCosts(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim despatch As New Despatch(sysArgs)
+        despatch.OpenRecord(MakeSalesDespatch(sysArgs, True)).ThrowIfError()
+        Save(New DespatchSundryCost(sysArgs) With {.DespatchId = CInt(despatch.ID), .SundryCostTypeId = MakeSundryCostType(sysArgs, ChargeMethod.ChargeMethodIndex.PercentageofSales), .Amount = 2D, .Quantity = 1D})
+        Dim result As IMethodResult
+        Try
+            result = New DorleZa.ApplicationLogic.StoredCosts.FobCalculator(sysArgs, Nothing).ProcessBatch(New List(Of Integer) From {despatch.OrderId})
+        Catch ex As Exception
+            result = New MethodResult(ex)
+        End Try
+        PrintRows(sysArgs, "PalletLineStoredCost", "SELECT c.PalletLineStoredCostId, c.PalletLineId, c.Quantity, c.Rate FROM PalletLineStoredCost c INNER JOIN DespatchSundryCost d ON d.DespatchSundryCostId = c.UniqueParentId WHERE d.DespatchID = @id", CInt(despatch.ID))
+        Return Outcome("ProcessBatch", result)
+    End Function
+
+    ''' <summary>A sundry cost type charged by the given method, its quantity given by hand or worked out.</summary>
+    Private Function MakeSundryCostType(ByVal sysArgs As ISystemArguments, ByVal method As ChargeMethod.ChargeMethodIndex, Optional ByVal manualQuantity As Boolean = False) As Integer
+        Dim stamp As String = NextStamp()
+        Dim cost As New SundryCostType(sysArgs) With {.SundryCostTypeCode = "SC" & stamp, .SundryCostTypeDescription = "Cost " & stamp, .ChargeMethodId = method,
+            .AllowManualQuantity = manualQuantity}
+        Save(cost)
+        Return CInt(cost.ID)
+    End Function
+
+    ''' <summary>Prints a job's failure; the command's exit code.</summary>
+    Private Function Outcome(ByVal job As String, ByVal result As IMethodResult) As Integer
+        If result.IsSuccessful Then Return 0
+        Console.Error.WriteLine(job & ": " & result.Result.ToString() & " " & result.ErrorMessage & result.WarningMessage)
+        Return 1
+    End Function
+
+#End Region
+
 #Region "Helpers"
 
     ''' <summary>The first two-digit packing code no packer has.</summary>

@@ -13,7 +13,11 @@ Public Module Program
         {"sales-reinvoice", AddressOf ApplicationLogicExamples.SalesReinvoice},
         {"reinstate-pallet", AddressOf ApplicationLogicExamples.ReinstatePallet},
         {"payment-pool", AddressOf ApplicationLogicExamples.PaymentPool},
-        {"stock-return", AddressOf ApplicationLogicExamples.StockReturn}
+        {"stock-return", AddressOf ApplicationLogicExamples.StockReturn},
+        {"despatch-costs", AddressOf ApplicationLogicExamples.DespatchCosts},
+        {"packrun-costs", AddressOf ApplicationLogicExamples.PackrunCosts},
+        {"purchase-order-costs", AddressOf ApplicationLogicExamples.PurchaseOrderCosts},
+        {"fob-costs", AddressOf ApplicationLogicExamples.FobCosts}
     }
 
     Public Function Main(ByVal args() As String) As Integer

@@ -2465,7 +2465,7 @@ CREATE TABLE [dbo].[PackrunLabourUnit] (
 )
 GO
 CREATE TABLE [dbo].[PackrunOperationalCost] (
-  [PackrunOperationalCostId] INT NOT NULL PRIMARY KEY, [PackrunId] INT DEFAULT -1,
+  [PackrunOperationalCostId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PackrunId] INT DEFAULT -1,
   [SundryCostTypeId] INT DEFAULT -1, [Quantity] DECIMAL(18,4) DEFAULT 0.0, [Rate] DECIMAL(18,4) DEFAULT 0.0,
   [GstApplicable] BIT DEFAULT 0, [VendorId] INT DEFAULT -1, [Exported] BIT DEFAULT 0,
   [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),

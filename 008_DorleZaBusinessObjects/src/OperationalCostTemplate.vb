@@ -348,12 +348,13 @@ Public Class OperationalCostTemplate
 
     ''' <summary>
     ''' Every read builds a new line object and runs a fresh query. Callers that loop over the lines
-    ''' should hold on to the list.
+    ''' should hold on to the list. The lines listed are those with the template's own deleted date (the lookup
+    ''' matches it exactly), so a template in use lists its lines in use.
     ''' </summary>
     Public ReadOnly Property OperationalCostTemplateLines As List(Of OperationalCostTemplateLine)
         Get
             Dim line As New OperationalCostTemplateLine(mSysArgs, mDbTransaction)
-            Return line.ListAsOperationalCostTemplateLinesByOperationalCostTemplateId(CInt(ID), CreatedDateTime)
+            Return line.ListAsOperationalCostTemplateLinesByOperationalCostTemplateId(CInt(ID), DeletedDate)
         End Get
     End Property
 

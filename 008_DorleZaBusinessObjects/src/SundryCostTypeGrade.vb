@@ -992,7 +992,8 @@ Public Class SundryCostTypeGrade
     ' Only an empty OptionalStringArgument is supported; any other value throws SystemException.
     Select Case filterArgs.OptionalStringArgument
       Case ""
-        list_sql = LIST_SQL
+        ' The local list_sql is the constant's name in another case, so the constant is named by its class.
+        list_sql = SundryCostTypeGrade.LIST_SQL
         list_sql_OrderBy = LIST_SQL_ORDER_BY
         list_sql_GroupBy = ""
       Case Else

@@ -88,10 +88,19 @@ Public Module ApplicationLogicExamples
     ''' </summary>
     Public Function DespatchScreenLines(ByVal sysArgs As ISystemArguments, ByVal despatchId As Integer) As DataTable
         Dim stamp As String = NextStamp()
-        Dim run As New PaymentRun(sysArgs) With {.PaymentRunNumber = "PR" & stamp}
+        Dim run As New PaymentRun(sysArgs) With {.PaymentRunNumber = "R" & stamp}
         Save(run)
-        Dim planting As New Planting(sysArgs) With {.PlantingCode = "PL" & stamp, .PlantedDate = DateTime.Today.AddYears(-1)}
-        Save(planting)
+        ' The first planting serves every example batch: plantings of one module, produce and variety may not overlap.
+        Dim planting As New Planting(sysArgs)
+        Dim plantingId As Object = Scalar(sysArgs, "SELECT MIN(PlantingId) FROM Planting WHERE PlantingId > @id", 0)
+        If plantingId Is Nothing OrElse IsDBNull(plantingId) Then
+            planting.AddNew()
+            planting.PlantingCode = "EXAMPLE"
+            planting.PlantedDate = DateTime.Today.AddYears(-1)
+            Save(planting)
+        Else
+            planting.OpenRecord(CInt(plantingId)).ThrowIfError()
+        End If
         Dim batch As New Batch(sysArgs) With {.BatchCode = "B" & stamp, .PlantingId = CInt(planting.ID), .HarvestDate = DateTime.Today, .PaymentRunId = CInt(run.ID)}
         Save(batch)
         Dim lines As New DataTable()
@@ -192,7 +201,7 @@ Public Module ApplicationLogicExamples
     ''' </summary>
     Public Function MakePaymentPool(ByVal sysArgs As ISystemArguments, ByRef data As DataTable, ByVal costFields As List(Of PaymentPoolHelper.CustomCost)) As Integer
         Dim stamp As String = NextStamp()
-        Dim run As New PaymentRun(sysArgs) With {.PaymentRunNumber = "PR" & stamp}
+        Dim run As New PaymentRun(sysArgs) With {.PaymentRunNumber = "R" & stamp}
         Save(run)
         Dim pool As New DorleZa.BusinessObjects.PaymentPool(sysArgs) With {.PaymentPoolCode = "PP" & stamp, .PaymentPoolDescription = "Pool " & stamp,
             .PaymentRunId = CInt(run.ID), .PaymentLevelId = 1}
@@ -294,7 +303,7 @@ Public Module ApplicationLogicExamples
     ''' (OperationalCostCalculator.RecalculatePackrunOperationalCostsByPackrunIds).
     ''' </summary>
     Public Function PackrunCosts(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
-        Dim run As New PaymentRun(sysArgs) With {.PaymentRunNumber = "PR" & NextStamp()}
+        Dim run As New PaymentRun(sysArgs) With {.PaymentRunNumber = "R" & NextStamp()}
         Save(run)
         Dim packrun As New Packrun(sysArgs) With {.FacilityId = MakeFacility(sysArgs), .PaymentRunId = CInt(run.ID)}
         Save(packrun)
@@ -309,6 +318,17 @@ Public Module ApplicationLogicExamples
     ''' charge of one, quantity given by hand), gets the template's cost lines (CostTemplateHelper.ApplyDefaultTemplatesToPurchaseOrder).
     ''' </summary>
     Public Function PurchaseOrderCosts(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim orderId As Integer = MakeTemplatedPurchaseOrder(sysArgs)
+        Dim result As IMethodResult = DorleZa.ApplicationLogic.Costs.CostTemplateHelper.ApplyDefaultTemplatesToPurchaseOrder(sysArgs, orderId, False)
+        PrintRows(sysArgs, "PurchaseOrderSundryCost", "SELECT PurchaseOrderSundryCostId, SundryCostTypeId, Quantity, PricePerUnit FROM PurchaseOrderSundryCost WHERE PurchaseOrderId = @id", orderId)
+        Return Outcome("ApplyDefaultTemplatesToPurchaseOrder", result)
+    End Function
+
+    ''' <summary>
+    ''' A grower's receipt (as for stock-return), a cost template of one line given to the grower and a purchase order on
+    ''' the receipt; returns the order's id.
+    ''' </summary>
+    Public Function MakeTemplatedPurchaseOrder(ByVal sysArgs As ISystemArguments) As Integer
         Dim packIds As New List(Of Integer)
         Dim facilityId, receiptId As Integer
         MakeInstorePallet(sysArgs, packIds, facilityId, receiptId)
@@ -320,9 +340,7 @@ Public Module ApplicationLogicExamples
         Save(New SupplierCostsTemplates(sysArgs) With {.SupplierId = receipt.SupplierId, .OperationalCostTemplateId = CInt(template.ID)})
         Dim order As New PurchaseOrder(sysArgs) With {.InwardsReceiptId = receiptId, .PurchaseOrderNumber = "PO" & NextStamp(), .ExchangeRate = 1D, .InvoiceDate = DateTime.Today}
         Save(order)
-        Dim result As IMethodResult = DorleZa.ApplicationLogic.Costs.CostTemplateHelper.ApplyDefaultTemplatesToPurchaseOrder(sysArgs, CInt(order.ID), False)
-        PrintRows(sysArgs, "PurchaseOrderSundryCost", "SELECT PurchaseOrderSundryCostId, SundryCostTypeId, Quantity, PricePerUnit FROM PurchaseOrderSundryCost WHERE PurchaseOrderId = @id", CInt(order.ID))
-        Return Outcome("ApplyDefaultTemplatesToPurchaseOrder", result)
+        Return CInt(order.ID)
     End Function
 
     ''' <summary>
@@ -406,6 +424,15 @@ Public Module ApplicationLogicExamples
             Throw New ApplicationException(bo.GetType().Name & ": " & result.ErrorMessage & " " & result.ToValidationString())
         End If
     End Sub
+
+    ''' <summary>The first column of the first row a query finds; @id takes the given value.</summary>
+    Private Function Scalar(ByVal sysArgs As ISystemArguments, ByVal sql As String, ByVal id As Integer) As Object
+        Dim db = CType(sysArgs, SystemArguments).Db
+        Using cmd As Common.DbCommand = db.GetSqlStringCommand(sql)
+            db.AddInParameter(cmd, "@id", DbType.Int32, id)
+            Return db.ExecuteScalar(cmd)
+        End Using
+    End Function
 
     ''' <summary>Prints the rows a query finds, one line each, under a title; @id takes the given value.</summary>
     Private Sub PrintRows(ByVal sysArgs As ISystemArguments, ByVal title As String, ByVal sql As String, ByVal id As Integer)

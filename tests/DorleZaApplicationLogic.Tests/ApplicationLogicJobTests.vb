@@ -1,0 +1,131 @@
+Imports System.Data
+Imports DorleZa.ApplicationLogic.Invoices
+Imports DorleZa.BusinessObjects
+Imports DorleZaExamples
+Imports Torvovia.Core
+Imports Torvovia.Interfaces
+Imports Xunit
+
+''' <summary>
+''' A new catalog on the SQL Server stand-in (127.0.0.1:1433) with the DorleZa tables, set up once for the class as the
+''' examples program sets up its own.
+''' </summary>
+Public Class ApplicationLogicDatabase
+
+    Public ReadOnly App As CoreApplication = New CoreApplication(
+        $"Data Source=127.0.0.1,1433;Initial Catalog=DorleZaLogic{Guid.NewGuid().ToString("N").Substring(0, 8)};User ID=sa;Password=sa", False)
+
+    Public Sub New()
+        Dim installed As IMethodResult = DorleZaApplication.InstallAndRegister(App.SysArgs)
+        Assert.True(installed.Result = IMethodResult.MethodResultStatus.Success, installed.ErrorMessage)
+        DorleZa.ApplicationLogic.NotificationHandlers.NotificationRegistry.Register(App)
+        App.SysArgs.AppUserId = 1
+    End Sub
+
+    ''' <summary>The first column of the first row a query finds; @id takes the given value.</summary>
+    Public Function Scalar(ByVal sql As String, ByVal id As Integer) As Object
+        Dim db = CType(App.SysArgs, SystemArguments).Db
+        Using cmd As Common.DbCommand = db.GetSqlStringCommand(sql)
+            db.AddInParameter(cmd, "@id", DbType.Int32, id)
+            Return db.ExecuteScalar(cmd)
+        End Using
+    End Function
+
+End Class
+
+''' <summary>
+''' 007's jobs that only the DorleZa screens call, each through its entry point as the examples program's command calls
+''' it, on the rows the command makes for it.
+''' </summary>
+Public Class ApplicationLogicJobTests
+    Implements IClassFixture(Of ApplicationLogicDatabase)
+
+    Private ReadOnly _db As ApplicationLogicDatabase
+    Private ReadOnly _sysArgs As ISystemArguments
+
+    Public Sub New(ByVal db As ApplicationLogicDatabase)
+        _db = db
+        _sysArgs = db.App.SysArgs
+    End Sub
+
+    <Fact>
+    Public Sub AnInvoicedDespatchHasItsInvoiceLinesAndTheApprovedInvoiceOneApproval()
+        Dim despatchId As Integer = ApplicationLogicExamples.MakeSalesDespatch(_sysArgs, True)
+        Dim creator As New SalesInvoiceCreator(_sysArgs, Nothing)
+        Dim sinv As New SalesInvoice(_sysArgs)
+        Dim errMsg As String = ""
+        Assert.True(creator.InvoiceDespatch(errMsg, despatchId, ApplicationLogicExamples.DespatchScreenLines(_sysArgs, despatchId),
+                                            sinv.GetDespatchHandlingUnits(despatchId), sinv.GetDespatchPallets(despatchId), FromDespatchForm:=True), errMsg)
+        Dim invoiceId As Integer = CInt(_db.Scalar("SELECT SalesInvioceID FROM SalesInvoice WHERE DespatchID = @id AND DeletedDate > GETDATE()", despatchId))
+        Dim approved As IMethodResult = creator.ApproveSalesInvoice(invoiceId)
+        Assert.True(approved.IsSuccessful, approved.ErrorMessage)
+
+        Assert.Equal(12D, CDec(_db.Scalar("SELECT SUM(Quantity) FROM SalesInvoiceLine WHERE SalesInvoiceID = @id", invoiceId)))
+        Assert.Equal(8.5D, CDec(_db.Scalar("SELECT MAX(UnitPrice) FROM SalesInvoiceLine WHERE SalesInvoiceID = @id", invoiceId)))
+        Assert.Equal(1, CInt(_db.Scalar("SELECT COUNT(*) FROM InvoiceApproval WHERE InvoiceTypeId = 1 AND InvoiceId = @id AND DeletedDate > GETDATE()", invoiceId)))
+        Assert.True(CBool(_db.Scalar("SELECT Exported FROM Despatch WHERE DespatchID = @id", despatchId)))
+    End Sub
+
+    <Fact>
+    Public Sub ADespatchOfAnUnpricedOrderIsNotInvoiced()
+        Dim despatchId As Integer = ApplicationLogicExamples.MakeSalesDespatch(_sysArgs, False)
+        Dim errMsg As String = ""
+        Assert.False(New SalesInvoiceCreator(_sysArgs, Nothing).InvoiceDespatch(errMsg, despatchId,
+            ApplicationLogicExamples.DespatchScreenLines(_sysArgs, despatchId), Nothing, Nothing, FromDespatchForm:=True))
+        Assert.Equal("Order must be priced before invoicing", errMsg)
+        Assert.Equal(0, CInt(_db.Scalar("SELECT COUNT(*) FROM SalesInvoice WHERE DespatchID = @id", despatchId)))
+    End Sub
+
+    <Fact>
+    Public Sub AProcessedPoolPaysItsGrowerPerProductLessThePoolCost()
+        Dim costFields As New List(Of PaymentPoolHelper.CustomCost)
+        Dim data As DataTable = Nothing
+        Dim poolId As Integer = ApplicationLogicExamples.MakePaymentPool(_sysArgs, data, costFields)
+        Dim result As IMethodResult = New PaymentPoolHelper(_sysArgs, poolId).ProcessPayment(data, costFields)
+        Assert.True(result.IsSuccessful, result.ErrorMessage)
+
+        Dim invoiceId As Integer = CInt(_db.Scalar("SELECT PaymentInvoiceId FROM PaymentInvoice WHERE PaymentPoolId = @id", poolId))
+        Assert.Equal(1680D, CDec(_db.Scalar("SELECT SUM(Total) FROM PaymentInvoiceLine WHERE PaymentInvoiceId = @id", invoiceId)))
+        Assert.Equal(35D, CDec(_db.Scalar("SELECT SUM(Total) FROM PaymentInvoiceCostLine WHERE PaymentInvoiceId = @id AND CostTypeId = -3 AND PaymentPoolCostId > 0", invoiceId)))
+        Assert.True(CBool(_db.Scalar("SELECT Processed FROM PaymentPool WHERE PaymentPoolId = @id", poolId)))
+    End Sub
+
+    <Fact>
+    Public Sub APoolThatDoesNotExistIsNotProcessed()
+        Dim result As IMethodResult = New PaymentPoolHelper(_sysArgs, 99999).ProcessPayment(New DataTable(), New List(Of PaymentPoolHelper.CustomCost))
+        Assert.False(result.IsSuccessful)
+        Assert.StartsWith("Error opening payment pool record", result.ErrorMessage)
+    End Sub
+
+    <Fact>
+    Public Sub APurchaseOrderGetsItsGrowersTemplateCost()
+        Dim orderId As Integer = ApplicationLogicExamples.MakeTemplatedPurchaseOrder(_sysArgs)
+        DorleZa.ApplicationLogic.Costs.CostTemplateHelper.ApplyDefaultTemplatesToPurchaseOrder(_sysArgs, orderId, False)
+
+        Assert.Equal(1, CInt(_db.Scalar("SELECT COUNT(*) FROM PurchaseOrderSundryCost WHERE PurchaseOrderId = @id", orderId)))
+        Assert.Equal(15D, CDec(_db.Scalar("SELECT SUM(Quantity * PricePerUnit) FROM PurchaseOrderSundryCost WHERE PurchaseOrderId = @id", orderId)))
+    End Sub
+
+    <Fact>
+    Public Sub APurchaseOrderThatDoesNotExistGetsNoCosts()
+        Assert.False(DorleZa.ApplicationLogic.Costs.CostTemplateHelper.ApplyDefaultTemplatesToPurchaseOrder(_sysArgs, 99999, False).IsSuccessful)
+    End Sub
+
+    <Fact>
+    Public Sub OnlyAnInstorePalletIsReturned()
+        Dim packIds As New List(Of Integer)
+        Dim palletId As Integer = ApplicationLogicExamples.MakeWrittenOffPallet(_sysArgs, packIds)
+        Dim facilityId As Integer = CInt(_db.Scalar("SELECT FacilityId FROM Pallet WHERE PalletId = @id", palletId))
+        Dim errMsg As String = ""
+        Assert.False(New DorleZa.ApplicationLogic.StockReturns.StockReturnHelper(_sysArgs).ReturnInwardsPallets(
+            New Dictionary(Of Integer, IEnumerable(Of Integer)) From {{palletId, packIds}}, -1, facilityId,
+            DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.ReturnInwardsPalletTransaction, errMsg))
+        Assert.EndsWith("must be instore to return.", errMsg)
+    End Sub
+
+    <Fact>
+    Public Sub APalletThatDoesNotExistIsNotReinstated()
+        Assert.False(New DorleZa.ApplicationLogic.ReinstatePacks.ReinstatePackHelper(_sysArgs, Nothing).ReinstatePallet(99999, New List(Of Integer) From {1}).IsSuccessful)
+    End Sub
+
+End Class

@@ -117,7 +117,6 @@ namespace SqlServerStandIn
             switch (w0)
             {
                 case "SELECT": case "WITH": Select(t); return;
-                case "INSERT" when w1 == "BULK": InsertBulk(t); return;
                 case "INSERT": case "UPDATE": case "DELETE": Dml(t); return;
                 case "TRUNCATE": Exec(Tr(t)); if (_tranCount > 0) Exec("START TRANSACTION"); Done(0, 0); return;
                 case "DECLARE": Declare(t); return;
@@ -402,7 +401,6 @@ namespace SqlServerStandIn
                         RunNested(Convert.ToString(Eval(args[0])), vars);
                         return;
                     }
-                case "sp_tablecollations_100": case "sp_tablecollations_90": TableCollations(Convert.ToString(Eval(args[0]))); return;
                 case "sp_helpfile":
                     Select(Tsql.Group(Tsql.Tokenize("SELECT 'master' AS name, 1 AS fileid, '" + DataDir() + "master.mdf' AS filename, 'PRIMARY' AS filegroup, '0 KB' AS size, 'Unlimited' AS maxsize, '10%' AS growth, 'data only' AS [usage]")));
                     return;

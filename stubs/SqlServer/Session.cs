@@ -1,5 +1,5 @@
 // Part of the stand-in for Microsoft SQL Server: one client connection - PRELOGIN, LOGIN7, SQL
-// batches, RPC requests (sp_executesql), transaction manager requests, bulk loads and attention - each SQL
+// batches, RPC requests (sp_executesql), transaction manager requests and attention - each SQL
 // Server session being one MariaDB session.
 using System;
 using System.Collections.Generic;
@@ -40,7 +40,6 @@ namespace SqlServerStandIn
                         case 0x01: Request(() => RunBatch(new TdsReader(msg, SkipHeaders(msg)).Unicode((msg.Length - SkipHeaders(msg)) / 2), null)); break;
                         case 0x03: Request(() => Rpc(msg)); break;
                         case 0x0E: Request(() => TransactionRequest(msg)); break;
-                        case 0x07: Request(() => BulkLoad(msg)); break;
                         case 0x06: W.Done(0xFD, 0x20, 0, 0); W.Flush(_s, 4, _packetSize); break;
                         default: Console.WriteLine("spid " + _spid + ": unsupported packet type 0x" + type.ToString("X2")); return;
                     }

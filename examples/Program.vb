@@ -9,6 +9,18 @@ Public Module Program
 
     ''' <summary>The commands by name; each takes the system arguments and its own arguments, and returns the exit code.</summary>
     Private ReadOnly Commands As New Dictionary(Of String, Func(Of ISystemArguments, String(), Integer))(StringComparer.OrdinalIgnoreCase) From {
+        {"myob-advance-export", AddressOf Accounting.MyobAdvanceExportCommand},
+        {"bc-export", AddressOf Accounting.BusinessCentralExportCommand},
+        {"print-label", AddressOf PackingLine.PrintLabel},
+        {"scale-weight", AddressOf PackingLine.ScaleWeight},
+        {"payment", AddressOf Payments.Payment},
+        {"profit-and-loss", AddressOf ProfitAndLoss.Calculate},
+        {"despatch-documents", AddressOf Documents.DespatchDocuments},
+        {"packout-report", AddressOf Documents.PackoutReport},
+        {"picker-import", AddressOf ImportExamples.PickerImport},
+        {"custom-file-import", AddressOf ImportExamples.CustomFileImport},
+        {"receipt-import", AddressOf ImportExamples.ReceiptImport},
+        {"order-import", AddressOf ImportExamples.OrderImport},
         {"sales-invoice", AddressOf ApplicationLogicExamples.SalesInvoice},
         {"sales-reinvoice", AddressOf ApplicationLogicExamples.SalesReinvoice},
         {"reinstate-pallet", AddressOf ApplicationLogicExamples.ReinstatePallet},
@@ -17,7 +29,23 @@ Public Module Program
         {"despatch-costs", AddressOf ApplicationLogicExamples.DespatchCosts},
         {"packrun-costs", AddressOf ApplicationLogicExamples.PackrunCosts},
         {"purchase-order-costs", AddressOf ApplicationLogicExamples.PurchaseOrderCosts},
-        {"fob-costs", AddressOf ApplicationLogicExamples.FobCosts}
+        {"fob-costs", AddressOf ApplicationLogicExamples.FobCosts},
+        {"gardelin-connect", AddressOf WebApi.GardeLinConnect},
+        {"gardelin-put", AddressOf WebApi.GardeLinPut},
+        {"gardelin-masterdata-import", AddressOf WebApi.GardeLinMasterDataImport},
+        {"gardelin-inventory-import", AddressOf WebApi.GardeLinInventoryImport},
+        {"gardelin-dispatch-import", AddressOf WebApi.GardeLinDispatchImport},
+        {"gardelin-soh-export", AddressOf WebApi.GardeLinSohExport},
+        {"gardelin-dispatch-export", AddressOf WebApi.GardeLinDispatchExport},
+        {"gardelin-packsummary-export", AddressOf WebApi.GardeLinPackSummaryExport},
+        {"freshplatform-connect", AddressOf WebApi.FreshPlatformConnect},
+        {"packrun-rejects", AddressOf WebApi.PackrunRejects},
+        {"po-download", AddressOf SftpExamples.PurchaseOrderDownload},
+        {"b2be-upload", AddressOf SftpExamples.B2beUpload},
+        {"banking-export", AddressOf ExportExamples.BankingExport},
+        {"payroll-export", AddressOf ExportExamples.PayrollExport},
+        {"despatch-edi-export", AddressOf ExportExamples.DespatchEdiExport},
+        {"accounting-export", AddressOf ExportExamples.AccountingExport}
     }
 
     Public Function Main(ByVal args() As String) As Integer

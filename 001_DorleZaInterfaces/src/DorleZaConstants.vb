@@ -204,14 +204,19 @@ Public Class DorleZaConstants
     ''' values and a "TTnn_" member is nn; for the other members no code states the stored id, so they are numbered
     ''' from 100 and members spelt alike (Dispatch/Despatch, with or without "_") share one value. CreatePallet and
     ''' CreatePacks, which Pallet.CreateNewPallet and Pack's receipting use, are the NewPallet and NewPack that
-    ''' TransactionManager.Process handles. ReinstatePalletsOnScreen and ReinstatePacksOnScreen, whose trans pallets and
+    ''' TransactionManager.Process handles; so is PackRunClosed, with which Pallet.CreateNewPallets makes a receipt's
+    ''' pallets. Receipt (the receipt importer's and InwardsReceipt's packs moved onto pallets) is PalletisePack,
+    ''' and ReceivePalletsToFacility (ReceiptPalletToFacility's pallets and packs linked to the receipt and put in
+    ''' its facility) is NewReceipt.
+    ''' ReinstatePalletsOnScreen and ReinstatePacksOnScreen, whose trans pallets and
     ''' packs ReinstatePackHelper hands over for bulk insert, are the BulkInsertTransactionRecords that does it;
     ''' ReturnInwardsPallet and ReturnInwardsPack, StockReturnHelper's returned pallets and packs, are the
     ''' ReturnInwardsPalletTransaction and ReturnInwardsPackTransaction that return them.
+    ''' Add_Pack, which Pack.CreatePacks and CopyPack use, is NewPack too.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
-        Add_Pack = 101
+        Add_Pack = NewPack
         AddToReworkRun = 102
         AdjustmentPackagingRunPackagingMaterial = 103
         AdjustmentSalesMaterial = 104
@@ -393,7 +398,7 @@ Public Class DorleZaConstants
         PackReworkedOnPallet = 266
         PackReworkedStore = 267
         PackrunAllocate = 268
-        PackRunClosed = 269
+        PackRunClosed = NewPallet
         PackrunDeallocate = 270
         PackRunOffLine = 271
         PackRunTip = 272
@@ -464,13 +469,13 @@ Public Class DorleZaConstants
         ptPackagingMaterialReceipt = 330
         Re_Activate_Pack = 331
         ReAssignPack = 332
-        Receipt = 333
+        Receipt = PalletisePack
         ReceiptAmendment = 11
         ReceiptBin = 334
         ReceiptPackaging = 335
         ReceiptSupplyPackaging = 336
         ReceiveInwardsRecieptTransaction = 337
-        ReceivePalletsToFacility = 338
+        ReceivePalletsToFacility = NewReceipt
         ReinstatePack = 339
         ReinstatePacksOnScreen = BulkInsertTransactionRecords
         ReinstatePalletLine = 341

@@ -3989,7 +3989,7 @@ CREATE TABLE [dbo].[ShiftType] (
 )
 GO
 CREATE TABLE [dbo].[Shipment] (
-  [ShipmentId] INT NOT NULL PRIMARY KEY, [ShipmentNumber] NVARCHAR(MAX) DEFAULT '',
+  [ShipmentId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [ShipmentNumber] NVARCHAR(MAX) DEFAULT '',
   [ShipmentTypeId] INT DEFAULT -1, [ShippingCompanyId] INT DEFAULT -1, [VesselId] INT DEFAULT -1,
   [LoadPortId] INT DEFAULT -1, [DestinationPortId] INT DEFAULT -1, [BookingRefNo] NVARCHAR(MAX) DEFAULT '',
   [ContainerReleaseNo] NVARCHAR(MAX) DEFAULT '', [WaybillNumber] NVARCHAR(MAX) DEFAULT '',
@@ -4521,7 +4521,7 @@ INSERT INTO [dbo].[AccountingSystem] ([AccountingSystemId], [AccountingSystemCod
   (14, 'Custom', 'Custom'), (15, 'BusinessCe', 'Business Central');
 GO
 INSERT INTO [dbo].[AttributeType] ([AttributeTypeId], [AttributeType]) VALUES
-  (1, 'Supplier'), (2, 'Location'), (3, 'Customer'), (4, 'Marketer'), (5, 'Product');
+  (1, 'Supplier'), (2, 'Facility'), (3, 'Customer'), (4, 'Marketer'), (5, 'Product');
 GO
 INSERT INTO [dbo].[BankAccountFormat] ([BankAccountFormatId], [BankAccountFormatCode], [BankAccountFormatDescription]) VALUES
   (1, 'Nz', 'Nz'), (2, 'Aus', 'Aus');
@@ -4530,14 +4530,14 @@ INSERT INTO [dbo].[BankingExportFormat] ([BankingExportFormatId], [BankingExport
   (1, 'Anz'), (2, 'Bnz'), (3, 'Asb');
 GO
 INSERT INTO [dbo].[BatchCreationRule] ([BatchCreationRuleId], [BatchCreationRuleCode]) VALUES
-  (1, 'FarmBatchCreationRule'), (2, 'BatchPerPlanting');
+  (1, 'BatchPerHarvestDate'), (2, 'BatchPerPlanting');
 GO
 INSERT INTO [dbo].[BinFillingMode] ([BinFillingModeId], [BinFillingModeCode], [BinFillingModeDescription]) VALUES
   (3, 'Add', 'Add'), (4, 'AddDifference', 'Add Difference'), (5, 'Both', 'Both');
 GO
 INSERT INTO [dbo].[CharacteristicParent] ([CharacteristicParentId], [CharacteristicParentDescription]) VALUES
-  (1, 'Despatch'), (2, 'Credit Note'), (3, 'Purchase Order'), (4, 'Packrun'), (5, 'Template'),
-  (6, 'Payment Account'), (7, 'Payment Account Operational Cost'), (8, 'Debit'), (9, 'Sell Line'),
+  (1, 'Despatch'), (2, 'Credit'), (3, 'Purchase Order'), (4, 'Packrun'), (5, 'Template'),
+  (6, 'Payment Account'), (7, 'Payment Account Operational Cost'), (8, 'Debit'), (9, 'Master Purchase Order'),
   (10, 'Payment Pool'), (11, 'Cash On Delorvery'), (12, 'Pack'), (13, 'Purchase Order Header');
 GO
 INSERT INTO [dbo].[CharacteristicType] ([CharacteristicTypeId], [CharacteristicTypeDescription]) VALUES
@@ -4738,13 +4738,13 @@ INSERT INTO [dbo].[InvoiceNumberFormat] ([InvoiceNumberFormatId], [InvoiceNumber
   (1, 'Pooland Grower Number'), (2, 'Increment');
 GO
 INSERT INTO [dbo].[InvoiceType] ([InvoiceTypeId], [InvoiceTypeCode], [InvoiceTypeDescription]) VALUES
-  (1, 'SalesInvoice', 'Sales Invoice'), (2, 'SalesCredit', 'Sales Credit'),
-  (3, 'ServiceInvoice', 'Service Invoice'), (4, 'PurchaseOrder', 'Purchase Order'),
-  (5, 'SelfBilledPayment', 'Self Billed Payment'), (7, 'PurchaseOrderGroup', 'Purchase Order Group'),
-  (9, 'DebitNote', 'Debit Note'), (10, 'GrowerPayment', 'Grower Payment'),
-  (11, 'PaymentAdvice', 'Payment Advice'), (12, 'RestockingFee', 'Restocking Fee'),
-  (13, 'FreightCharge', 'Freight Charge'), (14, 'StatementInvoice', 'Statement Invoice'),
-  (15, 'LabourChargeInvoice', 'Labour Charge Invoice'), (16, 'LabourPayment', 'Labour Payment');
+  (1, 'SalesInvoice', 'Sales Invoice'), (2, 'CreditNote', 'Credit Note'),
+  (3, 'ServiceInvoice', 'Service Invoice'), (4, 'PurchaseOrder', 'Purchase Order'), (5, 'Bcti', 'Bcti'),
+  (7, 'PurchaseOrderGroup', 'Purchase Order Group'), (9, 'DebitNote', 'Debit Note'),
+  (10, 'GrowerPayment', 'Grower Payment'), (11, 'PaymentAdvice', 'Payment Advice'),
+  (12, 'RestockingFee', 'Restocking Fee'), (13, 'FreightCharge', 'Freight Charge'),
+  (14, 'StatementInvoice', 'Statement Invoice'), (15, 'LabourChargeInvoice', 'Labour Charge Invoice'),
+  (16, 'LabourPayment', 'Labour Payment');
 GO
 INSERT INTO [dbo].[InwardReceiptCharacteristic] ([InwardReceiptCharacteristicId], [InwardReceiptCharacteristicDescription]) VALUES
   (1, 'Grade'), (2, 'Variety'), (3, 'Supplier');
@@ -4817,30 +4817,29 @@ INSERT INTO [dbo].[OrderStatus] ([OrderStatusID], [OrderStatusDescription]) VALU
   (1, 'Current'), (2, 'Archived'), (3, 'Completed'), (4, 'Cancelled'), (5, 'Pending'), (6, 'Provisional');
 GO
 INSERT INTO [dbo].[OrderType] ([OrderTypeID], [OrderTypeDescription]) VALUES
-  (1, 'Sales Order'), (2, 'Transfer'), (3, 'Sale And Transfer'), (4, 'Packaging Transfer'),
-  (5, 'Seed Planting'), (11, 'Stock'), (12, 'Purchase'), (13, 'Internal'), (14, 'Colour Packing'),
-  (15, 'Return Order');
+  (1, 'Sale'), (2, 'Transfer'), (3, 'Sale And Transfer'), (4, 'Packaging Transfer'), (5, 'Seed Planting'),
+  (11, 'Stock'), (12, 'Purchase'), (13, 'Internal'), (14, 'Colour Packing'), (15, 'Return Order');
 GO
 INSERT INTO [dbo].[OrderUnitType] ([OrderUnitTypeID], [OrderUnitTypeCode]) VALUES
-  (1, 'Kg'), (2, 'Count'), (3, 'Trays'), (4, 'MixCount'), (8, 'Pallet'), (13, 'Both'), (14, 'TrayOrUnit');
+  (1, 'Kg'), (2, 'Count'), (3, 'Pack'), (4, 'MixCount'), (8, 'Pallet'), (13, 'Both'), (14, 'TrayOrUnit');
 GO
 INSERT INTO [dbo].[PackagingMaterialReceiptStatus] ([PackagingMaterialReceiptStatusId], [PackagingMaterialReceiptStatusDescription]) VALUES
   (2, 'Processed');
 GO
 INSERT INTO [dbo].[PackingMode] ([PackingModeId], [PackingModeCode], [PackingModeDescription]) VALUES
-  (1, 'PalletPacking', 'Pallet Packing'), (2, 'Unpalletised', 'Unpalletised');
+  (1, 'Palletised', 'Palletised'), (2, 'Unpalletised', 'Unpalletised');
 GO
 INSERT INTO [dbo].[PackoutReportFormat] ([PackoutReportFormatId], [PackoutReportFormatCode], [PackoutReportFormatDescription]) VALUES
-  (1, 'GardeVia', 'Garde Via'), (2, 'VeldeRix', 'Velde Rix'), (3, 'Lanlebex', 'Lanlebex'),
+  (1, 'GardeVia', 'Garde Via'), (2, 'VeldeRix', 'Velde Rix'), (3, 'PackingStation', 'Packing Station'),
   (4, 'EvtaLia', 'Evta Lia'), (5, 'ZennoTra', 'Zenno Tra'), (6, 'AutoCalculateWaste', 'Auto Calculate Waste'),
   (7, 'Overpack', 'Overpack'), (8, 'DalvaTroStandard', 'Dalva Tro Standard'),
   (9, 'DalvaTroIxrolio', 'Dalva Tro Ixrolio'), (10, 'DalvaTroDorviVia', 'Dalva Tro Dorvi Via'),
-  (11, 'DalvaTroBraronor', 'Dalva Tro Braronor'),
-  (12, 'AvocadoElviriaBrasaZaquash', 'Avocado Elviria Brasa Zaquash'), (13, 'FenmeBex', 'Fenme Bex'),
-  (14, 'BelraNor', 'Belra Nor'), (15, 'BrideVia', 'Bride Via'), (16, 'EvtaLiaNew', 'Evta Lia New'),
-  (17, 'Rice', 'Rice'), (18, 'BelraNorVic', 'Belra Nor Vic'), (19, 'AvocadoEvtaTor', 'Avocado Evta Tor'),
-  (20, 'NewZealandFruit', 'New Zealand Fruit'), (21, 'NormerixLiteSpreadsheet', 'Normerix Lite Spreadsheet'),
-  (22, 'CYNETEC', 'CYNETEC'), (23, 'FensaLinPackaging', 'Fensa Lin Packaging'), (24, 'BelneFen', 'Belne Fen'),
+  (11, 'DalvaTroBraronor', 'Dalva Tro Braronor'), (12, 'BrasaZaquash', 'Brasa Zaquash'),
+  (13, 'FenmeBex', 'Fenme Bex'), (14, 'BelraNor', 'Belra Nor'), (15, 'BrideVia', 'Bride Via'),
+  (16, 'EvtaLiaNew', 'Evta Lia New'), (17, 'Rice', 'Rice'), (18, 'BelraNorVic', 'Belra Nor Vic'),
+  (19, 'AvocadoEvtaTor', 'Avocado Evta Tor'), (20, 'NewZealandFruit', 'New Zealand Fruit'),
+  (21, 'NormerixLiteSpreadsheet', 'Normerix Lite Spreadsheet'), (22, 'CYNETEC', 'CYNETEC'),
+  (23, 'FensaLinPackaging', 'Fensa Lin Packaging'), (24, 'BelneFen', 'Belne Fen'),
   (25, 'BelvarexPackaging', 'Belvarex Packaging'), (26, 'DalvatroVelralin', 'Dalvatro Velralin'),
   (27, 'ANT', 'ANT'), (28, 'ObvoToRun', 'Obvo To Run'), (29, 'EVRETO', 'EVRETO'), (30, 'ASP', 'ASP'),
   (31, 'ANTComponents', 'ANT Components'), (32, 'GaltatiaFreshPack', 'Galtatia Fresh Pack'),
@@ -4861,11 +4860,11 @@ INSERT INTO [dbo].[PackrunProcessingType] ([PackrunProcessingTypeId], [PackrunPr
   (2, 'Packed', 'Packed'), (5, 'Tipped', 'Tipped');
 GO
 INSERT INTO [dbo].[PackrunStatus] ([PackrunStatusID], [PackrunStatusDescription]) VALUES
-  (1, 'Open'), (2, 'Completed'), (3, 'Pending');
+  (1, 'Current'), (2, 'Completed'), (3, 'Pending');
 GO
 INSERT INTO [dbo].[PackStatus] ([PackStatusID], [PackStatusDescription]) VALUES
-  (1, 'Packed'), (2, 'In Pallet'), (3, 'Credit Deleted'), (4, 'Deleted'), (5, 'Re Tipped'), (6, 'Write Off'),
-  (7, 'Tipped'), (8, 'In Transit'), (9, 'Downgraded'), (10, 'Wasted'), (11, 'Allocated To Despatch'),
+  (1, 'Packed'), (2, 'Instore'), (3, 'Despatched'), (4, 'Deleted'), (5, 'Re Tipped'), (6, 'Write Off'),
+  (7, 'Tipped'), (8, 'In Transit'), (9, 'Downgraded'), (10, 'Wasted'), (11, 'Allocated'),
   (12, 'Allocated Packrun'), (13, 'Inbound'), (14, 'Returned'), (15, 'Proposed'), (16, 'Issued'),
   (20, 'Despatched In Progress'), (21, 'Packed And Sold'), (22, 'Provisional');
 GO
@@ -4879,9 +4878,9 @@ INSERT INTO [dbo].[PalletiseMode] ([PalletiseModeId], [PalletiseModeCode], [Pall
 GO
 INSERT INTO [dbo].[PalletStatus] ([PalletStatusID], [PalletStatusDescription]) VALUES
   (1, 'Instore'), (2, 'Despatched'), (3, 'Deleted'), (4, 'Tipped'), (5, 'In Transit'), (6, 'Write Off'),
-  (7, 'Packed'), (8, 'Allocated'), (9, 'Tipping'), (10, 'Allocated Packrun'), (11, 'Inbound'),
-  (12, 'Returned Dock Door'), (14, 'Proposed'), (15, 'Issued'), (17, 'Partial Dispatched'),
-  (22, 'Despatched In Progress'), (23, 'Despatch Baled'), (24, 'Awaiting Shipping Info');
+  (7, 'Packed'), (8, 'Allocated'), (9, 'Tipping'), (10, 'Allocated Packrun'), (11, 'Inbound'), (12, 'Returned'),
+  (14, 'Proposed'), (15, 'Issued'), (17, 'Partial Dispatched'), (22, 'Despatched In Progress'),
+  (23, 'Despatch Baled'), (24, 'Awaiting Shipping Info');
 GO
 INSERT INTO [dbo].[PaymentLevel] ([PaymentLevelId], [PaymentLevelCode], [PaymentLevelDescription]) VALUES
   (1, 'Supplier', 'Supplier'), (2, 'SupplierModule', 'Supplier Module'), (3, 'Packrun', 'Packrun');
@@ -4921,8 +4920,7 @@ INSERT INTO [dbo].[PricingPeriodType] ([PricingPeriodTypeId], [PricingPeriodType
   (1, 'Customer', 'Customer'), (2, 'Supplier', 'Supplier'), (3, 'Day', 'Day');
 GO
 INSERT INTO [dbo].[PrinterType] ([PrinterTypeId], [PrinterTypeCode], [PrinterTypeDescription]) VALUES
-  (1, 'Driver', 'Driver'), (2, 'Cloud', 'Cloud'), (3, 'iStar_Local', 'i Star_Local'),
-  (4, 'EvdaNia', 'Evda Nia');
+  (1, 'Driver', 'Driver'), (2, 'Cloud', 'Cloud'), (3, 'TcpIp', 'Tcp Ip'), (4, 'EvdaNia', 'Evda Nia');
 GO
 INSERT INTO [dbo].[PrintingAreaCustomDisplayModeMappingFieldName] ([PrintingAreaCustomDisplayModeMappingFieldNameId], [FieldName]) VALUES
   (1, 'Product Code'), (2, 'Product Description'), (3, 'Produce Code'), (4, 'Produce Description'),
@@ -4953,7 +4951,7 @@ INSERT INTO [dbo].[ProcessParentType] ([ProcessParentTypeId], [ProcessParentType
   (1, 'PalletLine', 'Pallet Line');
 GO
 INSERT INTO [dbo].[ProcessStatus] ([ProcessStatusId], [ProcessStatusCode], [ProcessStatusDescription]) VALUES
-  (1, 'Queued', 'Queued'), (2, 'InProgress', 'In Progress');
+  (1, 'Pending', 'Pending'), (2, 'InProgress', 'In Progress');
 GO
 INSERT INTO [dbo].[ProcessType] ([ProcessTypeId], [ProcessTypeCode], [ProcessTypeDescription]) VALUES
   (1, 'RecalculateStoredCosts', 'Recalculate Stored Costs');
@@ -5066,8 +5064,263 @@ GO
 INSERT INTO [dbo].[UnitOfMeasure] ([UnitOfMeasureId], [UnitOfMeasureCode], [UnitOfMeasureDescription]) VALUES
   (1, 'Kgs', 'Kgs'), (2, 'Unit', 'Unit'), (3, 'Bin', 'Bin'), (4, 'Tonnes', 'Tonnes');
 GO
+-- issue 24, MyobAdvanceExport (010): the sales invoice lines (TypeId 1) that the accounting export reads back by Id.
+-- The invoice number is the despatch's reference (as the sales invoice report prints it); account and sub-account are
+-- the product's accounting branch and sub-branch, as the purchase order group rows take theirs.
+CREATE VIEW [dbo].[vw_InvoiceLinesExport] AS
+SELECT si.[SalesInvioceID] AS [Id], d.[DespatchRef] AS [InvoiceNumber], si.[SalesInvoiceDate] AS [InvoiceDate],
+  p.[ProductCode], p.[ProductDescription], sil.[Quantity], sil.[UnitPrice], ISNULL(ol.[GSTApplicable], 0) AS [GSTApplicable],
+  sil.[Quantity] * sil.[UnitPrice] AS [Amount], c.[CustomerCode] AS [Code], CAST(0 AS BIT) AS [Selected],
+  1 AS [TypeId], 'Sales Invoice' AS [Type], o.[OrderNumber] AS [Reference], c.[DebtorId], dt.[DebtorCode] AS [Debtor],
+  -1 AS [SupplierId], 'N/A' AS [Supplier], c.[CustomerID] AS [CustomerId], c.[CustomerDescription] AS [Customer],
+  si.[Exported], p.[GSTApplicable] AS [GstApplicableProduct],
+  CASE WHEN ol.[GSTApplicable] = 1 AND p.[GSTApplicable] = 1 THEN sil.[Quantity] * sil.[UnitPrice] * ISNULL(g.[Rate], 0) / 100 ELSE 0 END AS [GstAmount],
+  ISNULL(m.[ExcludeFromAccountingExport], 0) AS [ExcludeFromAccountingExport], o.[OrderID], o.[OrderNumber], o.[OrderDate],
+  c.[GenerateSingleSalesInvoice], o.[PONumber], ab.[AccountingBranchCode] AS [Account],
+  ab.[AccountingBranchDescription] AS [AccountDescription], asb.[AccountingBranchCode] AS [SubAccount], c.[BranchCode] AS [Branch],
+  ol.[OrderUnitTypeID], ol.[LineNumber], c.[GLCode]
+FROM [dbo].[SalesInvoiceLine] sil
+  INNER JOIN [dbo].[SalesInvoice] si ON si.[SalesInvioceID] = sil.[SalesInvoiceID]
+  INNER JOIN [dbo].[Despatch] d ON d.[DespatchID] = si.[DespatchID]
+  INNER JOIN [dbo].[Order] o ON o.[OrderID] = d.[OrderID]
+  INNER JOIN [dbo].[Customer] c ON c.[CustomerID] = o.[CustomerID]
+  INNER JOIN [dbo].[Product] p ON p.[ProductId] = sil.[ProductID]
+  LEFT JOIN [dbo].[OrderLine] ol ON ol.[OrderLineID] = sil.[OrderLineId]
+  LEFT JOIN [dbo].[Debtor] dt ON dt.[DebtorId] = c.[DebtorId]
+  LEFT JOIN [dbo].[Marketer] m ON m.[MarketerId] = o.[MarketerId]
+  LEFT JOIN [dbo].[AccountingBranch] ab ON ab.[AccountingBranchId] = p.[AccountingBranchId]
+  LEFT JOIN [dbo].[AccountingBranch] asb ON asb.[AccountingBranchId] = p.[AccountingSubBranchId]
+  LEFT JOIN [dbo].[GSTRate] g ON g.[StartDate] <= si.[SalesInvoiceDate] AND g.[EndDate] >= si.[SalesInvoiceDate]
+WHERE sil.[DeletedDate] = '20991231' AND si.[DeletedDate] = '20991231';
+GO
+-- issue 24, BusinessCentralExport's sales invoices (010 BcSalesInvoice): the invoice headers it groups (one row per
+-- sales invoice line, filtered on UnitPrice) and the lines it sends. No table ties a sales invoice line to a
+-- sub-variety, so SubVarietyCode is NULL (the export then sends an empty PRODUCT dimension).
+CREATE VIEW [dbo].[vw_InvoiceLinesSales] AS
+SELECT si.[SalesInvioceID] AS [Id], d.[DespatchRef] AS [InvoiceNumber], c.[CustomerCode] AS [Code], o.[OrderDate],
+  si.[SalesInvoiceDate] AS [InvoiceDate], o.[PONumber] AS [ExternalDocumentNumber], t.[TraderCode], cur.[CurrencyCode],
+  f.[FacilityCode] AS [SourceFacilityCode], e.[EntityCode] AS [CustomerEntityCode], sil.[UnitPrice]
+FROM [dbo].[SalesInvoiceLine] sil
+  INNER JOIN [dbo].[SalesInvoice] si ON si.[SalesInvioceID] = sil.[SalesInvoiceID]
+  INNER JOIN [dbo].[Despatch] d ON d.[DespatchID] = si.[DespatchID]
+  INNER JOIN [dbo].[Order] o ON o.[OrderID] = d.[OrderID]
+  INNER JOIN [dbo].[Customer] c ON c.[CustomerID] = o.[CustomerID]
+  LEFT JOIN [dbo].[Trader] t ON t.[TraderId] = o.[TraderId]
+  LEFT JOIN [dbo].[Currency] cur ON cur.[CurrencyId] = o.[CurrencyId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = d.[SourceFacilityId]
+  LEFT JOIN [dbo].[Entity] e ON e.[EntityId] = c.[EntityID]
+WHERE sil.[DeletedDate] = '20991231' AND si.[DeletedDate] = '20991231';
+GO
+CREATE VIEW [dbo].[vw_BcInvoiceLineDimension] AS
+SELECT sil.[SalesInvoiceID] AS [SalesInvoiceId], CAST(NULL AS NVARCHAR(20)) AS [SubVarietyCode],
+  ab.[AccountingBranchCode], sm.[SupplierModuleCode], p.[ProductCode], p.[ProductDescription], sil.[Quantity],
+  sil.[UnitPrice] AS [PricePerUnit], u.[UnitOfMeasureCode]
+FROM [dbo].[SalesInvoiceLine] sil
+  INNER JOIN [dbo].[SalesInvoice] si ON si.[SalesInvioceID] = sil.[SalesInvoiceID]
+  INNER JOIN [dbo].[Despatch] d ON d.[DespatchID] = si.[DespatchID]
+  INNER JOIN [dbo].[Order] o ON o.[OrderID] = d.[OrderID]
+  INNER JOIN [dbo].[Product] p ON p.[ProductId] = sil.[ProductID]
+  LEFT JOIN [dbo].[AccountingBranch] ab ON ab.[AccountingBranchId] = p.[AccountingBranchId]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = o.[SupplierModuleId]
+  LEFT JOIN [dbo].[UnitOfMeasure] u ON u.[UnitOfMeasureId] = p.[DefaultUnitOfMeasureId]
+WHERE sil.[DeletedDate] = '20991231';
+GO
+-- issue 20 / 014 profit and loss (ProfitAndLossProcessQueueHelper, its payment account costs step:
+-- PaymentAccountCostCalculator reads what each payment account sold): the despatch product summaries with their
+-- product, despatch, order, customer and planting; sold kg and units are the summary's Weight and Quantity, TCEs its
+-- Quantity at the product's TCE.
+CREATE VIEW [dbo].[vw_PaymentAccountCostCalculation] AS
+SELECT S.PaymentAccountId, S.Weight AS KgSold, S.Quantity * P.TCE AS TceSold, P.BrandID, O.MarketerId, P.GradeId,
+  P.GrowingMethodId, P.PackTypeId, S.HarvestDate, S.PackedOnDate, P.ProductSizeId, P.ItemBrandId, P.FruitLabelId,
+  P.HandlingUnitId, M.SupplierId, P.ProductGroupID, PL.SeasonId, S.Quantity AS SoldUnits, S.RequiresCostRecalculation,
+  S.DespatchProductSummaryId, S.DespatchID, PL.SubVarietyId, P.VarietyId, P.ProduceId, O.CustomerID, C.CustomerGroupID,
+  O.OrderDate, D.DespatchDate, H.HandlingUnitTypeId
+FROM [dbo].[DespatchProductSummary] AS S INNER JOIN [dbo].[Product] AS P ON S.ProductId = P.ProductId
+  INNER JOIN [dbo].[HandlingUnit] AS H ON P.HandlingUnitId = H.HandlingUnitId
+  INNER JOIN [dbo].[Despatch] AS D ON S.DespatchID = D.DespatchID
+  LEFT OUTER JOIN [dbo].[Order] AS O ON D.OrderID = O.OrderID
+  LEFT OUTER JOIN [dbo].[Customer] AS C ON O.CustomerID = C.CustomerID
+  LEFT OUTER JOIN [dbo].[Batch] AS B ON S.InwardsBatchId = B.BatchId
+  LEFT OUTER JOIN [dbo].[Planting] AS PL ON B.PlantingId = PL.PlantingId
+  LEFT OUTER JOIN [dbo].[SupplierModule] AS M ON PL.SupplierModuleId = M.SupplierModuleId
+GO
 -- i25/sales invoicing: SalesInvoice.GetDespatchLines (SalesInvoiceCreator.UpdateExistingDespatchesForInvoicing) reads a despatch's lines.
 CREATE VIEW [dbo].[vw_DespatchLinesForUpdate] AS
 SELECT OrderLine.DespatchId AS DespatchID, OrderLine.ProductID AS ProductId, Product.FruitPerPack, Product.Weight, OrderLine.Quantity, OrderLine.OrderLineID
 FROM [dbo].[OrderLine] INNER JOIN [dbo].[Product] ON OrderLine.ProductID = Product.ProductId;
+GO
+-- issue 24 / B2Be EDI upload (010 B2beEdiExport.ExportEdiFile reads vw_B2beEdiExport): a row per order line of a despatch
+-- and address of the despatching facility's entity (EntityAddressId, the vendor address the export picks by type);
+-- the vendor is the source facility, the customer the order's customer at the despatch's delivery address.
+CREATE VIEW [dbo].[vw_B2beEdiExport] AS
+SELECT d.DespatchID, d.DespatchRef AS InvoiceNumber, d.EdiVersionNumber AS InvoiceVersion, o.PONumber, o.VersionNo AS POVersion,
+  o.OrderDate, d.DespatchDate AS DispatchDate, f.EDIName, cg.VendorNumber AS VendorCode, f.GSTNumber AS VendorTaxCode,
+  va.ExternalCode AS VendorAddressCode, va.StreetNumber AS VendorStreetNumber, va.StreetRoad AS VendorStreet, va.Suburb AS VendorSuburb,
+  va.CityTown AS VendorCity, va.Region AS VendorState, va.PostalCode AS VendorPostCode, va.Country AS VendorCountry, f.Phone AS VendorPhone,
+  c.ExternalCustomerCode AS CustomerCode, ca.ExternalCode AS CustomerAddressCode, ca.StreetNumber AS CustomerStreetNumber,
+  ca.StreetRoad AS CustomerStreet, ca.Suburb AS CustomerSuburb, ca.CityTown AS CustomerCity, ca.Region AS CustomerState,
+  ca.PostalCode AS CustomerPostCode, ca.Country AS CustomerCountry, cur.CurrencyCode, o.ExchangeRate AS FXRate, g.Rate AS GSTRate,
+  o.Comment, p.ExternalProductCode AS ProductCode, p.ProductDescription, p.ProductCode AS InternalProductCode,
+  p.ExternalProductBarCode AS GTIN, p.FruitPerPack AS ProductCount, u.OrderUnitTypeCode AS UOM, ol.Quantity,
+  ol.PricePerUnit AS UnitPrice, ol.GSTApplicable AS ProductGSTApplicable, d.TransportCost, d.GSTApplicable AS TransportGSTApplicable,
+  va.EntityAddressTypeId AS VendorAddressTypeId, o.OrderID, o.OrderNumber, va.EntityAddressId, ol.OrderLineID
+FROM [dbo].[Despatch] d
+  INNER JOIN [dbo].[Order] o ON o.OrderID = d.OrderID
+  INNER JOIN [dbo].[OrderLine] ol ON ol.DespatchId = d.DespatchID
+  INNER JOIN [dbo].[Product] p ON p.ProductId = ol.ProductID
+  INNER JOIN [dbo].[Customer] c ON c.CustomerID = o.CustomerID
+  INNER JOIN [dbo].[Facility] f ON f.FacilityId = d.SourceFacilityId
+  INNER JOIN [dbo].[EntityAddress] va ON va.EntityId = f.EntityId
+  LEFT JOIN [dbo].[CustomerGroup] cg ON cg.CustomerGroupID = c.CustomerGroupID
+  LEFT JOIN [dbo].[EntityAddress] ca ON ca.EntityAddressId = d.EntityAddressID
+  LEFT JOIN [dbo].[Currency] cur ON cur.CurrencyId = o.CurrencyId
+  LEFT JOIN [dbo].[OrderUnitType] u ON u.OrderUnitTypeID = ol.OrderUnitTypeID
+  LEFT JOIN [dbo].[GSTRate] g ON d.DespatchDate BETWEEN g.StartDate AND g.EndDate;
+GO
+-- i18 palletising (GetScannedPallet, Pallet.GetPalletPacks; 017's pallet cards): the packs of a pallet
+CREATE VIEW [dbo].[vw_PalletPacks] AS
+SELECT pk.PackID, pk.PackNumber, pk.PackedOnDate, pk.BestBeforeDate, pk.DisplayUntilDate, pk.ProductID AS ProductId,
+  pr.ProductCode AS Product, pr.ProductDescription, pk.PalletID, pa.PalletNumber, pd.ProduceImage, ps.ProductSizeCode,
+  hu.HandlingUnitCode, hu.FillByWeight, pr.InwardsProduct, pk.Weight, b.BatchCode, o.OrderNumber, r.PackrunCode,
+  pl.PlantingCode, sm.SupplierModuleDescription, s.SupplierCode, m.MarketerCode, sv.SubVarietyCode, pk.HarvestDate,
+  pr.FruitPerPack, pr.ReportingUnitID, q.LotNumber, g.GradeCode, br.BrandCode, pk.FairTrade, pk.TempPalletId
+FROM dbo.Pack pk
+  LEFT JOIN dbo.Pallet pa ON pa.PalletId = pk.PalletID
+  LEFT JOIN dbo.Product pr ON pr.ProductId = pk.ProductID
+  LEFT JOIN dbo.Produce pd ON pd.ProduceId = pr.ProduceId
+  LEFT JOIN dbo.ProductSize ps ON ps.ProductSizeId = pr.ProductSizeId
+  LEFT JOIN dbo.HandlingUnit hu ON hu.HandlingUnitId = pr.HandlingUnitId
+  LEFT JOIN dbo.Grade g ON g.GradeId = pr.GradeId
+  LEFT JOIN dbo.Brand br ON br.BrandId = pr.BrandID
+  LEFT JOIN dbo.Batch b ON b.BatchId = pk.BatchId
+  LEFT JOIN dbo.PackJob j ON j.PackJobID = pk.PackJobID
+  LEFT JOIN dbo.Packrun r ON r.PackrunId = j.PackrunID
+  LEFT JOIN dbo.OrderLine ol ON ol.OrderLineID = pk.PackedOrderLineID
+  LEFT JOIN dbo.[Order] o ON o.OrderID = ol.OrderID
+  LEFT JOIN dbo.Planting pl ON pl.PlantingId = pk.PlantingID
+  LEFT JOIN dbo.SupplierModule sm ON sm.SupplierModuleId = pl.SupplierModuleId
+  LEFT JOIN dbo.Supplier s ON s.SupplierId = sm.SupplierId
+  LEFT JOIN dbo.Marketer m ON m.MarketerId = s.MarketerId
+  LEFT JOIN dbo.SubVariety sv ON sv.SubVarietyId = pl.SubVarietyId
+  LEFT JOIN dbo.PackrunQCLot q ON q.PackrunQCLotId = pk.PackrunQcLotId;
+GO
+-- issue 20 / 016 documents (ReportHelper's consignment note and delivery docket, through
+-- ReportDataFactory.GetDeliveryDocketDataSource, which sums and groups it): one row a despatched pack, with its
+-- pallet, product, order, customer, delivery address, source facility and grower; Quantity 1, Kgs, net and payload
+-- weight the pack's weight (the data source adds the pallet's tare); figures no table holds (price per kg, gross
+-- weight, days to destination, class, tiered product) NULL.
+CREATE VIEW [dbo].[vw_DeliveryDocket] AS
+SELECT D.DespatchID, D.DespatchRef, D.DespatchDate, D.EstimatedArrivalDate, D.PalletSpaces, D.ChepDocketNumber, D.Docket2,
+  D.Docket3, O.OrderID, O.OrderTypeID, O.OrderNumber, O.PONumber, F.FacilityCode AS SourceFacilityCode,
+  F.FacilityDescription AS SourceFacilityDescription, C.CustomerCode AS DestinationCode,
+  C.CustomerDescription AS DestinationDescription, DA.StreetNumber AS DestinationStreetNo, DA.StreetRoad AS DestinationRoad,
+  DA.Suburb AS DestinationSuburb, DA.CityTown AS DestinationTown, DA.Region AS DestinationRegion,
+  DA.PostalCode AS DestinationPostCode, DA.Country AS DestinationCountry, PA.PalletNumber, CPD.CustomerProductNumber,
+  CPD.CustomerProductDescription, 1 AS Quantity, T.TransportCompanyCode, T.TransportCompanyDescription, CG.VendorNumber,
+  V.VarietyCode, V.VarietyDescription, PT.PalletTypeDescription, PT.PalletTypeCode, FA.StreetNumber AS SourceStreetNo,
+  FA.StreetRoad AS SourceRoad, FA.Suburb AS SourceSuburb, FA.CityTown AS SourceTown, FA.Region AS SourceRegion,
+  FA.PostalCode AS SourcePostCode, FA.Country AS SourceCountry, PR.PackTypeId, PK.PackTypeCode, PK.PackTypeDescription,
+  PR.ProductSizeId, PS.ProductSizeCode, PS.ProductSizeDescription, PR.HandlingUnitId, H.HandlingUnitDescription,
+  PR.FruitPerPack, PR.GradeId, G.GradeDescription, O.MarketerId, M.UseDetailsForDespatchDocuments, D.CustomerPackingNumber,
+  D.Truck, D.Driver, B.BrandCode, PR.LabelProductText, B.BrandDescription, PRN.Instructions, F.ReportAddress,
+  P.Weight AS Kgs, CAST(NULL AS DECIMAL(18,4)) AS PricePerKg, M.MarketerDescription, M.MarketerAddress,
+  ISNULL(H.CountUnitsAtPalletLevel, 0) AS CountUnitsAtPalletLevel, PR.Weight, OL.PricePerUnit, DA.GardeLinAddress, PR.OrderUnitTypeID AS OrderUnitTypeId,
+  D.PrimaryDespatch, O.CustomOrderNumber, P.Weight AS NettWeight, CAST(NULL AS DECIMAL(18,4)) AS GrossWeight,
+  P.Weight AS PayeLoadWeight, ISNULL(PT.TareWeight, 0) AS PalletTareWeight, T.AccountNumber, PD.ProduceCode,
+  PD.ProduceDescription, PT.IsBinPalletType AS IsBin, MK.MarketCode, MK.MarketDescription,
+  CAST(NULL AS INT) AS DaysToDestination, D.GrossWeight AS ContainerGrossWeight, D.ContainerTareWeight, D.BookingRefNo,
+  O.DeliveryDocketNumber, C.CustomerDescription, PL.PlantingCode, D.TempRecorder1, D.TempRecorder2, D.ContainerNumber,
+  D.SealNumber, SC.ShippingCompanyName, ST.ShipmentTypeDescription, VS.VesselDescription, O.Voyage,
+  DP.PortDescription AS DestinationPortDescription, LP.PortDescription AS LoadPortDescription,
+  GR.SupplierDescription AS Grower, PR.TCE AS TCEs, SV.SubVarietyCode, CAST(NULL AS NVARCHAR(50)) AS Class,
+  H.HandlingUnitCode, CAST(NULL AS NVARCHAR(100)) AS TieredProductDescription, CAST(NULL AS NVARCHAR(50)) AS TieredProductCode,
+  OL.Quantity AS OrderedQuantity, O.PaymentTerms, TR.TraderCode, TR.TraderDescription, D.BillofLadingComments,
+  D.TransportTemp, D.FreightCustomerNumber, D.DeliveryNote, FC.FreightChargeCode, OU.OrderUnitTypeCode,
+  SU.SupplierDescription
+FROM [dbo].[DespatchPack] AS DPK INNER JOIN [dbo].[Despatch] AS D ON DPK.DespatchId = D.DespatchID
+  INNER JOIN [dbo].[Pack] AS P ON DPK.PackId = P.PackID
+  INNER JOIN [dbo].[Pallet] AS PA ON P.PalletID = PA.PalletId
+  INNER JOIN [dbo].[Product] AS PR ON P.ProductID = PR.ProductId
+  LEFT OUTER JOIN [dbo].[PalletType] AS PT ON PA.PalletTypeId = PT.PalletTypeID
+  LEFT OUTER JOIN [dbo].[PackType] AS PK ON PR.PackTypeId = PK.PackTypeId
+  LEFT OUTER JOIN [dbo].[ProductSize] AS PS ON PR.ProductSizeId = PS.ProductSizeId
+  LEFT OUTER JOIN [dbo].[HandlingUnit] AS H ON PR.HandlingUnitId = H.HandlingUnitId
+  LEFT OUTER JOIN [dbo].[Grade] AS G ON PR.GradeId = G.GradeId
+  LEFT OUTER JOIN [dbo].[Variety] AS V ON PR.VarietyId = V.VarietyId
+  LEFT OUTER JOIN [dbo].[Produce] AS PD ON PR.ProduceId = PD.ProduceId
+  LEFT OUTER JOIN [dbo].[Brand] AS B ON PR.BrandID = B.BrandId
+  LEFT OUTER JOIN [dbo].[OrderUnitType] AS OU ON PR.OrderUnitTypeID = OU.OrderUnitTypeID
+  LEFT OUTER JOIN [dbo].[PackJob] AS PJ ON P.PackJobID = PJ.PackJobID
+  LEFT OUTER JOIN [dbo].[Packrun] AS PRN ON PJ.PackrunID = PRN.PackrunId
+  LEFT OUTER JOIN [dbo].[OrderLine] AS OL ON DPK.DispatchedOrderLineId = OL.OrderLineID
+  LEFT OUTER JOIN [dbo].[Order] AS O ON D.OrderID = O.OrderID
+  LEFT OUTER JOIN [dbo].[Customer] AS C ON O.CustomerID = C.CustomerID
+  LEFT OUTER JOIN [dbo].[CustomerGroup] AS CG ON C.CustomerGroupID = CG.CustomerGroupID
+  LEFT OUTER JOIN [dbo].[CustomerGroupProductDefinition] AS CPD ON CPD.CustomerGroupId = C.CustomerGroupID AND CPD.ProductId = PR.ProductId
+  LEFT OUTER JOIN [dbo].[EntityAddress] AS DA ON D.EntityAddressID = DA.EntityAddressId
+  LEFT OUTER JOIN [dbo].[Facility] AS F ON D.SourceFacilityId = F.FacilityId
+  LEFT OUTER JOIN [dbo].[EntityAddress] AS FA ON F.EntityId = FA.EntityId
+  LEFT OUTER JOIN [dbo].[Marketer] AS M ON O.MarketerId = M.MarketerId
+  LEFT OUTER JOIN [dbo].[TransportCompany] AS T ON D.LocalTransportCompanyID = T.TransportCompanyId
+  LEFT OUTER JOIN [dbo].[Market] AS MK ON O.MarketId = MK.MarketId
+  LEFT OUTER JOIN [dbo].[ShippingCompany] AS SC ON O.ShippingCompanyId = SC.ShippingCompanyId
+  LEFT OUTER JOIN [dbo].[ShipmentType] AS ST ON O.ShipmentTypeId = ST.ShipmentTypeId
+  LEFT OUTER JOIN [dbo].[Vessel] AS VS ON O.VesselId = VS.VesselId
+  LEFT OUTER JOIN [dbo].[Port] AS DP ON O.PortId = DP.PortId
+  LEFT OUTER JOIN [dbo].[Port] AS LP ON O.LoadPortId = LP.PortId
+  LEFT OUTER JOIN [dbo].[Trader] AS TR ON O.TraderId = TR.TraderId
+  LEFT OUTER JOIN [dbo].[FreightCharge] AS FC ON D.FreightChargeId = FC.FreightChargeId
+  LEFT OUTER JOIN [dbo].[Planting] AS PL ON P.PlantingID = PL.PlantingId
+  LEFT OUTER JOIN [dbo].[SubVariety] AS SV ON PL.SubVarietyId = SV.SubVarietyId
+  LEFT OUTER JOIN [dbo].[SupplierModule] AS SM ON PL.SupplierModuleId = SM.SupplierModuleId
+  LEFT OUTER JOIN [dbo].[Supplier] AS GR ON SM.SupplierId = GR.SupplierId
+  LEFT OUTER JOIN [dbo].[Supplier] AS SU ON D.SupplierID = SU.SupplierId
+GO
+-- issue 20 / 016 documents (ReportHelper's sales invoice for a despatch not yet exported): one row an order line
+-- despatched, with its despatch, order, customer, delivery address and source facility; the line's quantity, price
+-- and amount; the pallet count the despatch's pallet spaces.
+CREATE VIEW [dbo].[vw_DespatchInvoicePacks] AS
+SELECT D.DespatchID, D.DespatchRef, D.DespatchDate, D.EstimatedArrivalDate, D.PalletSpaces, O.OrderID, O.OrderTypeID,
+  O.OrderNumber, O.PONumber, F.FacilityCode AS SourceFacilityCode, F.FacilityDescription AS SourceFacilityDestination,
+  FA.StreetNumber AS SourceStreetNo, FA.StreetRoad AS SourceRoad, FA.Suburb AS SourceSuburb, FA.CityTown AS SourceCity,
+  FA.Country AS SourceCountry, FA.PostalCode AS SourcePostCode, C.CustomerCode AS DestinationCode,
+  C.CustomerDescription AS DestinationDescription, DA.StreetNumber AS DestinationStreetNo, DA.StreetRoad AS DestinationRoad,
+  DA.Suburb AS DestinationSuburb, DA.CityTown AS DestinationCity, DA.Country AS DestinationCountry,
+  DA.PostalCode AS DestinationPostCode, CPD.CustomerProductNumber, CPD.CustomerProductDescription,
+  OL.Quantity AS PackQuantity, OL.Quantity, OL.PricePerUnit AS UnitPrice, OL.Amount AS TotalPrice, CG.VendorNumber,
+  T.TransportCompanyCode, T.TransportCompanyDescription, CE.GstRegistrationNo, CG.CustomerGroupCode, O.PaymentTerms,
+  D.PalletSpaces AS PalletCount, D.ChepDocketNumber, D.GSTApplicable, PR.FruitPerPack,
+  PR.GSTApplicable AS GSTApplicableProduct, D.PrimaryDespatch, CU.CurrencyCode, OL.OrderUnitTypeID, PR.ProduceId,
+  D.TransportCost
+FROM [dbo].[OrderLine] AS OL INNER JOIN [dbo].[Despatch] AS D ON OL.DespatchId = D.DespatchID
+  INNER JOIN [dbo].[Order] AS O ON OL.OrderID = O.OrderID
+  INNER JOIN [dbo].[Product] AS PR ON OL.ProductID = PR.ProductId
+  LEFT OUTER JOIN [dbo].[Customer] AS C ON O.CustomerID = C.CustomerID
+  LEFT OUTER JOIN [dbo].[Entity] AS CE ON C.EntityID = CE.EntityId
+  LEFT OUTER JOIN [dbo].[CustomerGroup] AS CG ON C.CustomerGroupID = CG.CustomerGroupID
+  LEFT OUTER JOIN [dbo].[CustomerGroupProductDefinition] AS CPD ON CPD.CustomerGroupId = C.CustomerGroupID AND CPD.ProductId = PR.ProductId
+  LEFT OUTER JOIN [dbo].[EntityAddress] AS DA ON D.EntityAddressID = DA.EntityAddressId
+  LEFT OUTER JOIN [dbo].[Facility] AS F ON D.SourceFacilityId = F.FacilityId
+  LEFT OUTER JOIN [dbo].[EntityAddress] AS FA ON F.EntityId = FA.EntityId
+  LEFT OUTER JOIN [dbo].[TransportCompany] AS T ON D.LocalTransportCompanyID = T.TransportCompanyId
+  LEFT OUTER JOIN [dbo].[Currency] AS CU ON O.CurrencyId = CU.CurrencyId
+GO
+-- i20 banking export (BankingFileExportHelper.FetchPaymentLines, read by the ANZ, BNZ and ASB exports): each
+-- payment invoice line with its invoice, the grower (supplier) and the grower's bank account (Entity*, AccountName),
+-- and the pool's online banking code, whose account (Bank, Branch, AccountNo, Suffix, BankAccountName) pays it
+CREATE VIEW [dbo].[vw_ExportPaymentLines] AS
+SELECT pi.PaymentInvoiceId, pi.InvoiceDate, pil.Quantity, pil.Rate, pil.Total, pil.ProductId, pi.SupplierId, s.SupplierCode,
+  s.SupplierDescription, pp.PaymentPoolCode, pp.PaymentPoolDescription, obc.BankingCode, obc.OnlineBankingDescription,
+  obc.OriginatorName, obc.OriginatorPartyParticulars, obc.OriginatorPartyCode, obc.OriginatorPartyReference,
+  obc.OtherPartyParticulars, obc.OtherPartyCode, obc.OtherPartyReference, obc.OriginatorPartyParticularsEnumId,
+  obc.OriginatorPartyCodeEnumId, obc.OriginatorPartyReferenceEnumId, obc.OtherPartyParticularsEnumId,
+  obc.OtherPartyCodeEnumId, obc.OtherPartyReferenceEnumId, obc.Bank, obc.Branch, obc.AccountNo, obc.Suffix,
+  obc.AccountName AS BankAccountName, eba.Bank AS EntityBank, eba.Branch AS EntityBranch,
+  eba.AccountNo AS EntityAccountNo, eba.Suffix AS EntitySuffix, eba.AccountName
+FROM dbo.PaymentInvoiceLine pil
+  INNER JOIN dbo.PaymentInvoice pi ON pi.PaymentInvoiceId = pil.PaymentInvoiceId
+  INNER JOIN dbo.Supplier s ON s.SupplierId = pi.SupplierId
+  LEFT JOIN dbo.EntityBankAccount eba ON eba.EntityId = s.EntityId
+  LEFT JOIN dbo.PaymentPool pp ON pp.PaymentPoolId = pi.PaymentPoolId
+  LEFT JOIN dbo.OnlineBankingCode obc ON obc.OnlineBankingCodeId = pp.OnlineBankingCodeId;
 GO

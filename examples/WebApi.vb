@@ -1,0 +1,233 @@
+Imports FPMGardeLinWebApiCommunication
+Imports DorleZa.DataExport
+Imports DorleZa.DataImport
+Imports Newtonsoft.Json
+Imports Newtonsoft.Json.Linq
+
+''' <summary>
+''' The jobs that talk to the GardeLin/FPM web API (006) and the FreshPlatform quality API (012), each against its
+''' stand-in (scripts/webapi-start gardelin|freshplatform). The jobs find the servers through what they read: the
+''' GardeLinApiConnection row that gardelin-connect makes (code EXAMPLE) and AppRegistry's FreshPlatformApiUrl that
+''' freshplatform-connect sets; gardelin-put and the data files in examples/data/ make the data a job works on.
+''' </summary>
+Public Module WebApi
+
+    Private Const ConnectionCode As String = "EXAMPLE"
+
+#Region " Settings and data "
+
+    ''' <summary>
+    ''' gardelin-connect &lt;api url&gt; &lt;key&gt; &lt;secret&gt; &lt;facility code&gt;...: the connection row EXAMPLE at that url
+    ''' with the key the API issued (scripts/webapi-start gardelin prints it), and its facilities (made when missing).
+    ''' </summary>
+    Public Function GardeLinConnect(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim connection = FindConnection(sysArgs)
+        If connection Is Nothing Then
+            connection = New GardeLinApiConnection(sysArgs)
+            connection.AddNew()
+            connection.GardeLinApiConnectionCode = ConnectionCode
+        End If
+        connection.GardeLinApiUrl = args(0)
+        connection.GardeLinApiKey = args(1)
+        connection.GardeLinApiKeySecret = args(2)
+        If Not Saved(connection.SaveRecord()) Then Return 1
+        Registry.AppReg(sysArgs).DefaultGardeLinApiConnectionId = CInt(connection.ID)
+        ' The settings the customer import reads: the entity type and the address type of the customers it makes.
+        If Registry.AppReg(sysArgs).DefaultGardeLinEntityTypeId <= 0 Then
+            Dim entityType As New EntityType(sysArgs)
+            entityType.AddNew()
+            entityType.EntityTypeDescription = "GardeLin customer"
+            If Not Saved(entityType.SaveRecord()) Then Return 1
+            Registry.AppReg(sysArgs).DefaultGardeLinEntityTypeId = CInt(entityType.ID)
+            Dim addressType As New EntityAddressType(sysArgs)
+            addressType.AddNew()
+            addressType.EntityAddressTypeDescription = "Despatch"
+            If Not Saved(addressType.SaveRecord()) Then Return 1
+            Registry.AppReg(sysArgs).DefaultDespatchAddressType = CInt(addressType.ID)
+        End If
+        For Each code In args.Skip(3)
+            Dim facility = ExampleFacility(sysArgs, code)
+            If GardeLinApiConnectionFacility.GetItems(sysArgs, Nothing, CInt(connection.ID)).Any(Function(f) f.FacilityCode = code) Then Continue For
+            Dim link As New GardeLinApiConnectionFacility(sysArgs)
+            link.AddNew()
+            link.GardeLinApiConnectionId = CInt(connection.ID)
+            link.FacilityId = CInt(facility.ID)
+            If Not Saved(link.SaveRecord()) Then Return 1
+        Next
+        Console.WriteLine($"GardeLinApiConnection {connection.ID} {ConnectionCode}: {connection.GardeLinApiUrl}, key {args(1)}, facilities {String.Join(" ", args.Skip(3))}")
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' gardelin-put &lt;file.json&gt;: the site's data on the API, as the site would have sent it: each member of the
+    ''' file is a route under the API url and the JSON posted to it (signed in with the connection's key).
+    ''' </summary>
+    Public Function GardeLinPut(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim helper = NewHelper(sysArgs)
+        For Each route As JProperty In JObject.Parse(IO.File.ReadAllText(args(0))).Properties()
+            Dim response = helper.AuthenticatedPost(helper.WebApiUrl & "/" & route.Name, route.Value)
+            Console.WriteLine($"POST {route.Name}: {CInt(response.StatusCode)} {WebApiCommunicationHelper.GetResponseErrorMessage(response)}")
+            If Not response.IsSuccessStatusCode Then Return 1
+        Next
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' freshplatform-connect &lt;api url&gt; &lt;facility&gt; &lt;assessment type id&gt; &lt;platform facility&gt; &lt;attribute type id&gt;...:
+    ''' the quality settings that QualityManagerInterfaceFactory reads, and the facility's packrun report configuration
+    ''' (type 1) with a filter per attribute type, which QualityManagerInterfaceFreshPlatform reads.
+    ''' </summary>
+    Public Function FreshPlatformConnect(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Registry.AppReg(sysArgs).FreshPlatformApiUrl = args(0)
+        Registry.AppReg(sysArgs).UseFreshPlatformQuality = True
+        Dim config As New FreshPlatformReportConfiguration(sysArgs)
+        Dim existing As New FreshPlatformReportConfiguration.FilterArguments()
+        existing.FreshPlatformReportTypeId("=") = FreshPlatformReportType.FreshPlatformReportTypeIndex.RejectAnalysis
+        existing.Facilityid("=") = CInt(ExampleFacility(sysArgs, args(1)).ID)
+        If config.OpenRecordByFilterArguments(existing).Result <> IMethodResult.MethodResultStatus.Success Then config.AddNew()
+        config.FreshPlatformReportTypeId = FreshPlatformReportType.FreshPlatformReportTypeIndex.RejectAnalysis
+        config.Facilityid = CInt(ExampleFacility(sysArgs, args(1)).ID)
+        config.FreshPlatformAssessmentTypeId = CInt(args(2))
+        config.FreshPlatformFacility = args(3)
+        If Not Saved(config.SaveRecord()) Then Return 1
+        For Each attributeTypeId In args.Skip(4)
+            If config.FreshPlatformReportFilters.Any(Function(f) f.FreshPlatformReportAttributeTypeId = CInt(attributeTypeId)) Then Continue For
+            Dim filter As New FreshPlatformReportFilter(sysArgs)
+            filter.AddNew()
+            filter.FreshPlatformReportConfigurationId = CInt(config.ID)
+            filter.FreshPlatformReportFilterTypeId = FreshPlatformReportFilterType.FreshPlatformReportFilterTypeIndex.Packrun
+            filter.FreshPlatformReportAttributeTypeId = CInt(attributeTypeId)
+            If Not Saved(filter.SaveRecord()) Then Return 1
+        Next
+        Console.WriteLine($"FreshPlatformApiUrl {args(0)}, UseFreshPlatformQuality True; configuration {config.ID} of {args(1)}: assessment type {args(2)} at {args(3)}, attribute types {String.Join(" ", args.Skip(4))}")
+        Return 0
+    End Function
+
+#End Region
+
+#Region " Jobs "
+
+    ''' <summary>gardelin-masterdata-import &lt;site&gt; &lt;PROD|MISC|SUPP|DISP|PALIND&gt;...: GardeLinWebApiMasterDataImport.ImportMasterData.</summary>
+    Public Function GardeLinMasterDataImport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim import As New GardeLinWebApiMasterDataImport(sysArgs)
+        AddHandler import.MessageChanged, Sub(m) Console.WriteLine(m)
+        AddHandler import.ProgressChanged, Sub(p, m) If m <> "" Then Console.WriteLine(m)
+        Return Report(import.ImportMasterData(CInt(FindConnection(sysArgs).ID), args(0), New HashSet(Of String)(args.Skip(1))))
+    End Function
+
+    ''' <summary>
+    ''' packrun-rejects &lt;facility&gt; [packrun code]: the packrun report's reject analysis
+    ''' (PackRunReportHelper.CreateRejectAnalysisReport), its findings fetched from the quality platform; without a code
+    ''' a new packrun of the facility is made (its code printed).
+    ''' </summary>
+    Public Function PackrunRejects(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim packrun As New Packrun(sysArgs)
+        If args.Length < 2 OrElse packrun.OpenRecordByPackrunCode(args(1)).Result <> IMethodResult.MethodResultStatus.Success Then
+            Dim payRun As New PaymentRun(sysArgs) With {.PaymentRunNumber = "QM" & Date.Now.ToString("HHmmss")}
+            If Not Saved(payRun.SaveRecord()) Then Return 1
+            packrun = New Packrun(sysArgs)
+            packrun.AddNew()
+            packrun.FacilityId = CInt(ExampleFacility(sysArgs, args(0)).ID)
+            packrun.PaymentRunId = CInt(payRun.ID)
+            If Not Saved(packrun.SaveRecord()) Then Return 1
+            Console.WriteLine($"packrun {packrun.PackrunCode} made ({packrun.ID})")
+        End If
+        Dim rejects = New DorleZa.Reporting.PackRunReportHelper(sysArgs).CreateRejectAnalysisReport(True, CInt(packrun.ID), 0)
+        For Each row As DataRow In rejects.Rows
+            Console.WriteLine(String.Join(" | ", rejects.Columns.Cast(Of DataColumn).Select(Function(c) $"{c.ColumnName} {row(c)}")))
+        Next
+        Console.WriteLine($"{rejects.Rows.Count} reject rows")
+        Return 0
+    End Function
+
+    ''' <summary>gardelin-soh-export: SohWebApiExport.ExportSohData, each connection's facilities' stock on hand to its API.</summary>
+    Public Function GardeLinSohExport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim export As New SohWebApiExport(sysArgs)
+        AddHandler export.MessageChanged, Sub(m) Console.WriteLine(m)
+        AddHandler export.ProgressChanged, Sub(p, m) Console.WriteLine(m)
+        Return Report(export.ExportSohData())
+    End Function
+
+    ''' <summary>gardelin-dispatch-export &lt;despatch id&gt;: DispatchWebApiExport.ExportDispatchData through the EXAMPLE connection.</summary>
+    Public Function GardeLinDispatchExport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Return Report(New DispatchWebApiExport(sysArgs).ExportDispatchData(CInt(args(0)), CInt(FindConnection(sysArgs).ID)))
+    End Function
+
+    ''' <summary>gardelin-packsummary-export: PackSummaryWebApiExport.ExportPackSummaries, the packrun summaries to each connection's API.</summary>
+    Public Function GardeLinPackSummaryExport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim export As New PackSummaryWebApiExport(sysArgs)
+        AddHandler export.MessageChanged, Sub(m) Console.WriteLine(m)
+        AddHandler export.ProgressChanged, Sub(p, m) Console.WriteLine(m)
+        Return Report(export.ExportPackSummaries())
+    End Function
+
+    ''' <summary>
+    ''' gardelin-inventory-import &lt;site&gt; &lt;facility&gt;: the transfer requests sent to the site, fetched from the API,
+    ''' into the facility's inventory (WebApiInventoryImporter.ProcessImport, keeping their pack numbers).
+    ''' </summary>
+    Public Function GardeLinInventoryImport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim errMsg As String = ""
+        Dim requests = WebApiRequestHandler.GetWebApiRequestsByFilter(NewHelper(sysArgs), args(0),
+            New WebApiRequestHandler.WebApiRequestQuery With {.Type = RequestType.Transfer, .Status = RequestStatus.SentToSite}, errMsg)
+        If requests Is Nothing Then Console.Error.WriteLine(errMsg) : Return 1
+        Console.WriteLine($"{requests.Count} transfer requests: {String.Join(" ", requests.Select(Function(r) r.Reference))}")
+        Dim importer As New WebApiInventoryImporter(sysArgs)
+        Return Report(importer.ProcessImport(requests, ExampleFacility(sysArgs, args(1)), False))
+    End Function
+
+    ''' <summary>
+    ''' gardelin-dispatch-import &lt;facility&gt; &lt;destination facility&gt;: the dispatches kept on the API (as a sending
+    ''' site's dispatch export posted them) received from the facility (WebApiDispatchJsonImporter.ProcessImport), the
+    ''' destination facility being the answer to its prompt for each container.
+    ''' </summary>
+    Public Function GardeLinDispatchImport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim helper = NewHelper(sysArgs)
+        Dim response = helper.AuthenticatedGet(helper.GetUri(WebApiCommunicationHelper.ApiOperations.Dispatches))
+        If Not response.IsSuccessStatusCode Then Console.Error.WriteLine(WebApiCommunicationHelper.GetResponseErrorMessage(response)) : Return 1
+        Dim dispatches = JsonSerialisationHelper.GetJsonObject(Of List(Of DispatchJson))(response)
+        Console.WriteLine($"{dispatches.Count} dispatches: {String.Join(" ", dispatches.Select(Function(d) d.DispatchNumber))}")
+        Dim importer As New WebApiDispatchJsonImporter(sysArgs)
+        AddHandler importer.MessageChanged, Sub(m) Console.WriteLine(m)
+        Dim destinationId = CInt(ExampleFacility(sysArgs, args(1)).ID)
+        Return Report(importer.ProcessImport(dispatches, ExampleFacility(sysArgs, args(0)), Function(container, defaultFacilityId) destinationId))
+    End Function
+
+#End Region
+
+#Region " Helpers "
+
+    Private Function FindConnection(ByVal sysArgs As ISystemArguments) As GardeLinApiConnection
+        Return New GardeLinApiConnection(sysArgs).ListAsGardeLinApiConnections.FirstOrDefault(Function(c) c.GardeLinApiConnectionCode = ConnectionCode)
+    End Function
+
+    Private Function NewHelper(ByVal sysArgs As ISystemArguments) As WebApiCommunicationHelper
+        Return New WebApiCommunicationHelper(sysArgs, CInt(FindConnection(sysArgs).ID))
+    End Function
+
+    ''' <summary>The facility of that code, made when missing.</summary>
+    Private Function ExampleFacility(ByVal sysArgs As ISystemArguments, ByVal code As String) As Facility
+        Dim facility As New Facility(sysArgs)
+        If facility.OpenRecordByFacilityCode(code).Result <> IMethodResult.MethodResultStatus.Success Then
+            facility.AddNew()
+            facility.FacilityCode = code
+            facility.FacilityDescription = "Site " & code
+            Saved(facility.SaveRecord())
+        End If
+        Return facility
+    End Function
+
+    Private Function Saved(ByVal result As IMethodResult) As Boolean
+        If result.Result = IMethodResult.MethodResultStatus.Success Then Return True
+        Console.Error.WriteLine(result.ErrorMessage & result.ToValidationString())
+        Return False
+    End Function
+
+    Private Function Report(ByVal result As IMethodResult) As Integer
+        Dim ok = result.Result = IMethodResult.MethodResultStatus.Success OrElse result.Result = IMethodResult.MethodResultStatus.Successful
+        Console.WriteLine(If(ok, "done", $"failed ({CInt(result.Result)}): {result.ErrorMessage}"))
+        Return If(ok, 0, 1)
+    End Function
+
+#End Region
+
+End Module

@@ -373,7 +373,7 @@ Public Module ApplicationLogicExamples
     ''' <summary>Prints a job's failure; the command's exit code.</summary>
     Private Function Outcome(ByVal job As String, ByVal result As IMethodResult) As Integer
         If result.IsSuccessful Then Return 0
-        Console.Error.WriteLine(job & ": " & result.Result.ToString() & " " & result.ErrorMessage & result.WarningMessage)
+        Console.Error.WriteLine(job & ": " & result.ErrorMessage & " " & result.WarningMessage)
         Return 1
     End Function
 

@@ -32,12 +32,7 @@ Public Class HostedServiceFixture
         ' Rows that the service writes are read here as the service reads them, without the session cache.
         Application.SessionCache.DisableCache(App.SysArgs)
         ' A facility whose packer numbers its pallets and packs, the user's default facility.
-        Dim packer As New Packer(App.SysArgs) With {.PackerCode = "P1", .PackerDescription = "Line One", .PackerPackingCode = "12",
-            .NextUniquePackNumber = 1, .NextUniquePalletNumber = 1, .BatchCreationRuleId = BatchCreationRule.BatchCreationRuleIndex.BatchPerPlanting}
-        Succeeded(packer.SaveRecord())
-        Dim site As New Facility(App.SysArgs) With {.FacilityCode = "PH1", .FacilityDescription = "Packhouse One", .PackerId = CInt(packer.ID)}
-        Succeeded(site.SaveRecord())
-        FacilityId = CInt(site.ID)
+        FacilityId = NewFacilityWithPacker(App.SysArgs)
         Registry.UserReg(App.SysArgs).UserDefaultFacilityId = FacilityId
         ' The label printer, and the settings that send pack labels to it as a StarNet batch print service.
         Dim free As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
@@ -69,6 +64,16 @@ Public Class HostedServiceFixture
             .MaxReceivedMessageSize = 16000000}
         Service = New ChannelFactory(Of DorleZaDataService.IPrintingService)(binding, Url & "PrintingService.svc").CreateChannel()
     End Sub
+
+    ''' <summary>A facility PH1 with its packer P1, which numbers its pallets and packs; answers the facility's id.</summary>
+    Public Shared Function NewFacilityWithPacker(sysArgs As ISystemArguments) As Integer
+        Dim packer As New Packer(sysArgs) With {.PackerCode = "P1", .PackerDescription = "Line One", .PackerPackingCode = "12",
+            .NextUniquePackNumber = 1, .NextUniquePalletNumber = 1, .BatchCreationRuleId = BatchCreationRule.BatchCreationRuleIndex.BatchPerPlanting}
+        Succeeded(packer.SaveRecord())
+        Dim site As New Facility(sysArgs) With {.FacilityCode = "PH1", .FacilityDescription = "Packhouse One", .PackerId = CInt(packer.ID)}
+        Succeeded(site.SaveRecord())
+        Return CInt(site.ID)
+    End Function
 
     Public Shared Sub Succeeded(result As IMethodResult)
         If result.Result <> IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException($"{result.Result}: {result.ErrorMessage}{result.ToValidationString()}")

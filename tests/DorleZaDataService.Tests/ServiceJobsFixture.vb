@@ -88,14 +88,7 @@ Public Class ServiceJobsFixture
 
     ''' <summary>A facility with a packer, made once, as the packing line needs for its pallet numbers.</summary>
     Public Function FacilityId() As Integer
-        If _facilityId = 0 Then
-            Dim packer As New Packer(App.SysArgs) With {.PackerCode = "P1", .PackerDescription = "Line One", .PackerPackingCode = "12",
-                .NextUniquePackNumber = 1, .NextUniquePalletNumber = 1, .BatchCreationRuleId = BatchCreationRule.BatchCreationRuleIndex.BatchPerPlanting}
-            Saved(packer.SaveRecord())
-            Dim site As New Facility(App.SysArgs) With {.FacilityCode = "PH1", .FacilityDescription = "Packhouse One", .PackerId = CInt(packer.ID)}
-            Saved(site.SaveRecord())
-            _facilityId = CInt(site.ID)
-        End If
+        If _facilityId = 0 Then _facilityId = HostedServiceFixture.NewFacilityWithPacker(App.SysArgs)
         Return _facilityId
     End Function
 
@@ -106,10 +99,6 @@ Public Class ServiceJobsFixture
         If Not p.CreateNewPallet(-1, errMsg, palletId, status, facilityId:=FacilityId()) Then Throw New InvalidOperationException(errMsg)
         Return CStr(Sql("SELECT PalletNumber FROM dbo.Pallet WHERE PalletId = @p0", palletId))
     End Function
-
-    Public Shared Sub Saved(result As IMethodResult)
-        If result.Result <> IMethodResult.MethodResultStatus.Success Then Throw New InvalidOperationException(result.ErrorMessage & result.ToValidationString())
-    End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Process.Start("bash", $"-c ""kill $(cat '{_copy}/logs/service/fastcgi.pid' '{_copy}/logs/service/nginx.pid')""").WaitForExit()

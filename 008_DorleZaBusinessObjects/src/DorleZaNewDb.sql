@@ -5455,3 +5455,33 @@ FROM dbo.Pallet pa
   LEFT JOIN dbo.SupplierModule sm ON sm.SupplierModuleId = pl.SupplierModuleId
   LEFT JOIN dbo.Supplier s ON s.SupplierId = sm.SupplierId;
 GO
+-- the pallet roll-up (Pallet.RecalculatePalletLines, after packs move onto or off pallets: receipts, tipping, palletising,
+-- stock returns, reinstated packs): a pallet's lines are its packs that are neither deleted nor written off (write-offs have
+-- their own lines), one line a product, batch, pack job, QC lot, picker, pick rate, field pack quality, pack day, dates and
+-- fair trade flag, holding the count of its packs and their weight; the supplier's receipt is the pallet's inwards receipt.
+CREATE TYPE [dbo].[PalletId_TblType] AS TABLE ([PalletId] INT NOT NULL)
+GO
+CREATE PROCEDURE [dbo].[sp_BulkUpdatePalletLines] @PalletIds [dbo].[PalletId_TblType] READONLY AS
+BEGIN
+  DELETE FROM [dbo].[PalletLine] WHERE [PalletId] IN (SELECT [PalletId] FROM @PalletIds)
+  INSERT INTO [dbo].[PalletLine] ([PalletId], [ProductId], [BatchId], [PackJobId], [PackrunQcLotId], [PickerId], [PickRateId],
+    [FieldPackQualityId], [PackDate], [DisplayUntilDate], [BestBeforeDate], [HarvestDate], [Quantity], [Weight], [FairTrade],
+    [SupplierInwardsReceiptId])
+  SELECT p.[PalletID], p.[ProductID], p.[BatchId], p.[PackJobID], p.[PackrunQcLotId], p.[PickerId], p.[PickRateId],
+    p.[FieldPackQualityId], CAST(p.[PackedOnDate] AS DATE), p.[DisplayUntilDate], p.[BestBeforeDate], p.[HarvestDate], COUNT(*),
+    SUM(p.[Weight]), p.[FairTrade], CASE WHEN pa.[InwardsReceiptId] > 0 THEN pa.[InwardsReceiptId] ELSE 0 END
+  FROM [dbo].[Pack] p
+    JOIN [dbo].[Pallet] pa ON pa.[PalletId] = p.[PalletID]
+  WHERE p.[PalletID] IN (SELECT [PalletId] FROM @PalletIds) AND p.[DeletedDate] > GETDATE() AND p.[PackStatusID] NOT IN (4, 6)
+  GROUP BY p.[PalletID], p.[ProductID], p.[BatchId], p.[PackJobID], p.[PackrunQcLotId], p.[PickerId], p.[PickRateId],
+    p.[FieldPackQualityId], CAST(p.[PackedOnDate] AS DATE), p.[DisplayUntilDate], p.[BestBeforeDate], p.[HarvestDate], p.[FairTrade],
+    pa.[InwardsReceiptId]
+END
+GO
+CREATE PROCEDURE [dbo].[sp_UpdatePalletLines] @PalletId INT AS
+BEGIN
+  DECLARE @PalletIds [dbo].[PalletId_TblType]
+  INSERT INTO @PalletIds ([PalletId]) VALUES (@PalletId)
+  EXEC [dbo].[sp_BulkUpdatePalletLines] @PalletIds
+END
+GO

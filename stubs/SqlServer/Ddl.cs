@@ -74,6 +74,9 @@ namespace SqlServerStandIn
                         Exec("CREATE " + (unique ? "UNIQUE " : "") + Tr(t.Skip(at).ToList()));
                         return;
                     }
+                case "CREATE TYPE": case "DROP TYPE": case "DROP PROCEDURE": case "DROP PROC":
+                    TypeOrProcedureDdl(t, at);
+                    return;
                 case "DROP TABLE": case "DROP VIEW": case "DROP INDEX":
                     Exec(Tr(t));
                     return;

@@ -1,6 +1,6 @@
 // Part of the stand-in for Microsoft SQL Server: running a T-SQL batch statement by statement on
 // MariaDB - control flow, variables, SELECT into output parameters, result sets, transactions,
-// USE/CREATE DATABASE/BACKUP and the few system procedures the project calls.
+// USE/CREATE DATABASE/BACKUP, the few system procedures the project calls and its own (Procedures.cs).
 using System;
 using System.Collections.Generic;
 using System.Data;
@@ -62,13 +62,16 @@ namespace SqlServerStandIn
         private int DoneToken { get { return _inProc ? 0xFF : 0xFD; } }
 
         /// <summary>Runs a batch; errors end it with an ERROR token. Returns false on error.</summary>
-        private bool RunBatch(string sql, Dictionary<string, Var> vars, bool inProc = false)
+        private bool RunBatch(string sql, Dictionary<string, Var> vars, bool inProc = false, List<Stmt> stmts = null)
         {
             _vars = vars ?? new Dictionary<string, Var>(StringComparer.OrdinalIgnoreCase);
             _inProc = inProc;
             try
             {
-                foreach (var s in Tsql.Parse(sql)) Run(s);
+                var t = stmts == null ? Tsql.Group(Tsql.Tokenize(sql)) : null;
+                int proc = t == null ? -1 : ProcedureKeyword(t);
+                if (proc > 0) CreateProcedure(sql, t, proc);
+                else foreach (var s in stmts ?? Tsql.Parse(t)) Run(s);
             }
             catch (ReturnSignal) { }
             catch (Exception e)
@@ -80,6 +83,7 @@ namespace SqlServerStandIn
                 if (!inProc) W.Done(0xFD, 0x02, 0, 0);
                 return false;
             }
+            finally { if (_tableVars.Count > 0) DropTableVars(); }
             if (!inProc) W.Done(0xFD, 0, 0, 0);
             return true;
         }
@@ -314,7 +318,9 @@ namespace SqlServerStandIn
             {
                 if (d.Count < 2 || d[0].Kind != K.Var) throw new SqlError(102, "Incorrect syntax near 'DECLARE'.");
                 int at = d[1].Is("AS") ? 2 : 1;
-                if (d[at].Is("TABLE") || d[at].Is("CURSOR")) throw NotSupported(new List<Tok> { new Tok(K.Word, "DECLARE"), d[at] });
+                if (d[at].Is("CURSOR")) throw NotSupported(new List<Tok> { new Tok(K.Word, "DECLARE"), d[at] });
+                var columns = d[at].Is("TABLE") ? d[at + 1].Kids : ScalarTypes.Contains(d[at].Text) ? null : TableTypeColumns(TypeName(d, at));
+                if (columns != null) { _vars[d[0].Text] = NewTableVar(columns); continue; }
                 var v = new Var { Type = d[at].Text.ToLowerInvariant() };
                 int eq = d.FindIndex(k => k.IsOp("="));
                 _vars[d[0].Text] = v;
@@ -423,16 +429,18 @@ namespace SqlServerStandIn
                         return;
                     }
             }
-            throw new SqlError(2812, "Could not find stored procedure '" + string.Join(".", name) + "'. (The SQL Server stand-in has no stored procedures.)");
+            if (!ExecUserProcedure(name, args)) throw new SqlError(2812, "Could not find stored procedure '" + string.Join(".", name) + "'.");
         }
 
         private string DataDir() { return Convert.ToString(Scalar("SELECT @@datadir")); }
 
-        private void RunNested(string sql, Dictionary<string, Var> vars)
+        private void RunNested(string sql, Dictionary<string, Var> vars) { RunNested(Tsql.Parse(sql), vars); }
+
+        private void RunNested(List<Stmt> stmts, Dictionary<string, Var> vars)
         {
             var saved = _vars;
             _vars = vars;
-            try { foreach (var s in Tsql.Parse(sql)) Run(s); }
+            try { foreach (var s in stmts) Run(s); }
             catch (ReturnSignal) { }
             finally { _vars = saved; }
         }

@@ -1,9 +1,10 @@
 // Part of the stand-in for Microsoft SQL Server: one client connection - PRELOGIN, LOGIN7, SQL
-// batches, RPC requests (sp_executesql), bulk loads, transaction manager requests and attention - each SQL
+// batches, RPC requests (sp_executesql and the project's procedures), bulk loads, transaction manager requests and attention - each SQL
 // Server session being one MariaDB session.
 using System;
 using System.Collections.Generic;
 using System.IO;
+using System.Linq;
 using System.Net.Sockets;
 using MySqlConnector;
 
@@ -259,16 +260,26 @@ namespace SqlServerStandIn
             string lower = proc.ToLowerInvariant();
             if (lower.StartsWith("sys.")) lower = lower.Substring(4);
             if (lower == "sp_reset_connection") { ResetConnection(false); W.Done(0xFE, 0, 0, 0); return; }
-            if (lower != "sp_executesql" || ps.Count == 0)
-                throw new SqlError(2812, "Could not find stored procedure '" + proc + "'. (The SQL Server stand-in runs sp_executesql only.)");
+            Func<Param, string> name = p => p.Name.StartsWith("@") ? p.Name : "@" + p.Name;
             var vars = new Dictionary<string, Var>(StringComparer.OrdinalIgnoreCase);
-            for (int i = 2; i < ps.Count; i++)
-                vars[ps[i].Name.StartsWith("@") ? ps[i].Name : "@" + ps[i].Name] = new Var { Type = ps[i].Type.SqlName, Value = ps[i].Value };
-            bool ok = RunBatch(Convert.ToString(ps[0].Value), vars, inProc: true);
-            W.Byte(0x79); W.Int(ok ? 0 : -6);
-            for (int i = 2; i < ps.Count; i++)
+            int first = 2;
+            bool ok;
+            if (lower == "sp_executesql" && ps.Count > 0)
             {
-                if ((ps[i].Status & 1) == 0) continue;
+                for (int i = 2; i < ps.Count; i++) vars[name(ps[i])] = new Var { Type = ps[i].Type.SqlName, Value = ps[i].Value };
+                ok = RunBatch(Convert.ToString(ps[0].Value), vars, inProc: true);
+            }
+            else
+            {
+                var def = Procedure(new List<string>(proc.Split('.'))) ?? throw new SqlError(2812, "Could not find stored procedure '" + proc + "'.");
+                vars = BindParameters(def, ps.Select(p => new KeyValuePair<string, object>(p.Name == "" ? null : name(p), p.Value)).ToList());
+                first = 0;
+                ok = RunBatch(null, vars, inProc: true, stmts: Tsql.Parse(def.Body));
+            }
+            W.Byte(0x79); W.Int(ok ? 0 : -6);
+            for (int i = first; i < ps.Count; i++)
+            {
+                if ((ps[i].Status & 1) == 0 || ps[i].Name == "") continue;
                 var p = ps[i];
                 var v = vars[p.Name.StartsWith("@") ? p.Name : "@" + p.Name];
                 TdsType t = Writable(p.Type, v.Value);

@@ -3,6 +3,7 @@
 using System;
 using System.Collections.Generic;
 using System.IO;
+using System.Linq;
 using System.Text;
 
 namespace SqlServerStandIn
@@ -15,6 +16,8 @@ namespace SqlServerStandIn
         public byte Precision, Scale;
         public string SqlName;   // as T-SQL names it, e.g. "int", "nvarchar"
         public bool IsMax { get { return Length < 0; } }
+        public List<TdsType> Columns;   // a table-valued parameter's columns
+        public bool Default;            // a table-valued parameter's column sent with no data
 
         public static TdsType Int(int bytes) { return new TdsType { Code = 0x26, Length = bytes, SqlName = bytes == 1 ? "tinyint" : bytes == 2 ? "smallint" : bytes == 4 ? "int" : "bigint" }; }
         public static TdsType Bit() { return new TdsType { Code = 0x68, Length = 1, SqlName = "bit" }; }
@@ -85,6 +88,24 @@ namespace SqlServerStandIn
                 case 0x22: t.Length = Int(); t.SqlName = "image"; break;
                 case 0xF1: if (Byte() != 0) { BVarChar(); BVarChar(); Unicode(UShort()); } t.Length = -1; t.SqlName = "xml"; break;
                 case 0x62: t.Length = Int(); t.SqlName = "sql_variant"; break;
+                case 0xF3:
+                    {
+                        BVarChar(); BVarChar(); BVarChar();   // the table type's database, schema and name (the procedure declares it)
+                        int n = UShort();
+                        t.Columns = new List<TdsType>();
+                        for (int i = 0; n != 0xFFFF && i < n; i++)
+                        {
+                            Int();
+                            int flags = UShort();
+                            var c = TypeInfo();
+                            BVarChar();
+                            c.Default = (flags & 0x200) != 0;
+                            t.Columns.Add(c);
+                        }
+                        for (byte b = Byte(); b != 0; b = Byte()) { int k = UShort(); Pos += b == 0x10 ? k * 3 : k * 2; }   // ordering hints
+                        t.SqlName = "table";
+                        break;
+                    }
                 default: throw new SqlError(8016, "The incoming RPC parameter type 0x" + t.Code.ToString("X2") + " is not supported by the SQL Server stand-in.");
             }
             return t;
@@ -115,6 +136,12 @@ namespace SqlServerStandIn
                     d = Bytes(t.Length); break;
                 case 0x1F: d = null; break;
                 case 0x62: return Variant();
+                case 0xF3:
+                    {
+                        var rows = new List<object[]>();
+                        while (Byte() == 0x01) rows.Add(t.Columns.Select(c => c.Default ? DBNull.Value : Value(c)).ToArray());
+                        return rows;
+                    }
                 default: { int n = Byte(); d = n == 0 ? null : Bytes(n); break; }
             }
             return d == null ? DBNull.Value : Decode(t, d);

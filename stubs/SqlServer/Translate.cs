@@ -291,7 +291,7 @@ namespace SqlServerStandIn
             }
             Var v;
             if (!_vars.TryGetValue(name, out v)) throw new SqlError(137, "Must declare the scalar variable \"" + name + "\".");
-            return Literal(v.Value);
+            return v.Type == "table" ? new Tok(K.Raw, Q((string)v.Value)) : Literal(v.Value);
         }
 
         private static Tok Literal(object v)

@@ -133,9 +133,10 @@ namespace SqlServerStandIn
             return cur;
         }
 
-        public static List<Stmt> Parse(string sql)
+        public static List<Stmt> Parse(string sql) { return Parse(Group(Tokenize(sql))); }
+
+        public static List<Stmt> Parse(List<Tok> t)
         {
-            var t = Group(Tokenize(sql));
             var r = new List<Stmt>();
             int i = 0;
             while (i < t.Count) { var s = ParseOne(t, ref i); if (s != null) r.Add(s); }
@@ -227,6 +228,13 @@ namespace SqlServerStandIn
                 cur.Add(k);
             }
             return cur;
+        }
+
+        /// <summary>Tokens back into T-SQL text.</summary>
+        public static string Text(IEnumerable<Tok> t)
+        {
+            return string.Join(" ", t.Select(k => k.Kind == K.Paren ? "(" + Text(k.Kids) + ")" : k.Kind == K.Str ? "N'" + k.Text.Replace("'", "''") + "'"
+                : k.Kind == K.Quoted ? "[" + k.Text.Replace("]", "]]") + "]" : k.Kind == K.Bin ? "0x" + k.Text : k.Text));
         }
 
         /// <summary>Splits a token list at top-level commas.</summary>

@@ -5485,3 +5485,19 @@ BEGIN
   EXEC [dbo].[sp_BulkUpdatePalletLines] @PalletIds
 END
 GO
+-- issue 19 / coolstore moves (LocationRoom's MovePalletsToNewLocation, the data service's MovePalletsToNewLocation): the
+-- pallets as they are after the move, and a LocatePallet (37) transaction of the user holding each pallet at its new location.
+CREATE TYPE [dbo].[PalletLocation_TblType] AS TABLE ([PalletId] INT, [PalletNumber] NVARCHAR(MAX), [LocationRoomId] INT,
+  [LocationRoomAreaId] INT, [LocationRowId] INT, [LocationColumnId] INT, [LocationHeightId] INT, [PalletStatusId] INT)
+GO
+CREATE PROCEDURE [dbo].[sp_CreatePalletLocationTransaction] @Pallets [dbo].[PalletLocation_TblType] READONLY, @AppUserId INT AS
+BEGIN
+  INSERT INTO [dbo].[TransHeader] ([AppUserId], [ComputerName], [TransTypeId], [TransactionDate]) VALUES (@AppUserId, HOST_NAME(), 37, GETDATE())
+  DECLARE @TransHeaderId INT = SCOPE_IDENTITY()
+  INSERT INTO [dbo].[TransPallet] ([TransHeaderID], [PalletID], [PalletNumber], [PalletStatusID], [LocationRoomId], [LocationRoomAreaId],
+    [LocationRowId], [LocationColumnId], [LocationHeightId])
+  SELECT @TransHeaderId, [PalletId], [PalletNumber], [PalletStatusId], [LocationRoomId], [LocationRoomAreaId], [LocationRowId],
+    [LocationColumnId], [LocationHeightId]
+  FROM @Pallets
+END
+GO

@@ -268,7 +268,9 @@ namespace SqlServerStandIn
         private void Dml(List<Tok> t)
         {
             t = new List<Tok>(t);
-            if (t.Any(k => k.Is("OUTPUT"))) throw new SqlError(156, "The OUTPUT clause is not supported by the SQL Server stand-in.");
+            int output = t.FindIndex(k => k.Is("OUTPUT"));
+            if (output > 0 && t[0].Is("UPDATE") && !t.Skip(output).Any(k => k.Is("deleted"))) { UpdateOutput(t, output); return; }
+            if (output > 0) throw new SqlError(156, "The OUTPUT clause is supported by the SQL Server stand-in only in UPDATE, with inserted values.");
             int cmd = t[0].Is("INSERT") ? 0xC3 : t[0].Is("DELETE") ? 0xC4 : 0xC5;
             if (t[0].Is("INSERT"))
             {
@@ -309,6 +311,35 @@ namespace SqlServerStandIn
             if (_fmtOnly) return;
             long rows = Exec(Tr(t));
             Done(cmd, rows);
+        }
+
+        /// <summary>
+        /// UPDATE table SET ... OUTPUT inserted.col, ... [INTO target [(cols)]] [WHERE ...]: the rows' keys are read
+        /// first, then the update runs and the updated rows' columns go into the target or back as a result set.
+        /// </summary>
+        private void UpdateOutput(List<Tok> t, int output)
+        {
+            int set = t.FindIndex(k => k.Is("SET")), where = t.FindIndex(output, k => k.Is("WHERE")), into = t.FindIndex(output, k => k.Is("INTO"));
+            if (where < 0) where = t.Count;
+            if (into > where) into = -1;
+            if (t.Take(output).Any(k => k.Is("FROM"))) throw new SqlError(156, "UPDATE ... FROM with OUTPUT is not supported by the SQL Server stand-in.");
+            string table = Tr(t.GetRange(1, set - 1));
+            var raw = t.GetRange(output + 1, (into < 0 ? where : into) - output - 1);
+            var columns = new List<Tok>();
+            for (int i = 0; i < raw.Count; i++)
+                if (raw[i].Is("inserted") && i + 1 < raw.Count && raw[i + 1].IsOp(".")) i++;
+                else columns.Add(raw[i]);
+            string key = Convert.ToString(Query("SHOW KEYS FROM " + table + " WHERE Key_name = 'PRIMARY'")[0][4]);
+            string condition = Tr(t.Skip(where).ToList());
+            var keys = Query("SELECT " + Q(key) + " FROM " + table + " " + condition).Select(r => Convert.ToString(r[0], CultureInfo.InvariantCulture)).ToList();
+            var update = t.GetRange(0, output);
+            update.AddRange(t.Skip(where));
+            if (_fmtOnly) return;
+            long rows = Exec(Tr(update));
+            string select = "SELECT " + Tr(columns) + " FROM " + table + " WHERE " + (keys.Count == 0 ? "1 = 0" : Q(key) + " IN (" + string.Join(", ", keys.Select(Lit)) + ")");
+            if (into < 0) { using (var c = Command(select)) using (var rd = c.ExecuteReader()) SendResults(rd); }
+            else Exec("INSERT INTO " + Tr(t.GetRange(into + 1, where - into - 1)) + " " + select);
+            Done(0xC5, rows);
         }
 
         // ---- variables ----

@@ -1,6 +1,7 @@
 -- The records that the example commands' files name, made by ExampleRecords.Master on a catalog that has no
 -- supplier SUP1: a supplier (SUP1) with its orchard (ORCH1); for each product code the receipt workbook and XML
--- file carry, the product with its produce, variety, grade, size, handling unit and pallet type; the XML file's
+-- file carry, the product with its produce, variety, grade, size, handling unit and pallet type, each of these
+-- two with its packaging material (a receipt puts in its facility only pallets whose materials it finds); the XML file's
 -- carrier; the order file's customer (FRESHCO, its delivery address and its group's product number 123); for
 -- the banking export, SUP1's bank account and its payment invoice GP-1001 in pool POOL1, paid from the account
 -- of the pool's online banking code GROW; for the despatch EDI file, FRESHCO's group on the SmartFresh format (3)
@@ -24,9 +25,15 @@ GO
 INSERT INTO [dbo].[ProductSize] ([ProduceId], [ProductSizeCode], [ProductSizeDescription])
 SELECT [ProduceId], '80', 'Count 80' FROM [dbo].[Produce] WHERE [ProduceCode] = 'APL'
 GO
-INSERT INTO [dbo].[HandlingUnit] ([HandlingUnitCode], [HandlingUnitDescription], [TareWeight]) VALUES ('TRAY', 'Tray carton', 0.5)
+INSERT INTO [dbo].[PackagingMaterial] ([PackagingMaterialCode], [PackagingMaterialDescription]) VALUES ('TRAY', 'Tray carton')
 GO
-INSERT INTO [dbo].[PalletType] ([PalletTypeCode], [PalletTypeDescription], [TareWeight]) VALUES ('B', 'Bin pallet', 40)
+INSERT INTO [dbo].[PackagingMaterial] ([PackagingMaterialCode], [PackagingMaterialDescription], [PalletMaterial]) VALUES ('BINPAL', 'Bin pallet base', 1)
+GO
+INSERT INTO [dbo].[HandlingUnit] ([HandlingUnitCode], [HandlingUnitDescription], [TareWeight], [PackagingMaterialId])
+SELECT 'TRAY', 'Tray carton', 0.5, [PackagingMaterialId] FROM [dbo].[PackagingMaterial] WHERE [PackagingMaterialCode] = 'TRAY'
+GO
+INSERT INTO [dbo].[PalletType] ([PalletTypeCode], [PalletTypeDescription], [TareWeight], [PackagingMaterialId])
+SELECT 'B', 'Bin pallet', 40, [PackagingMaterialId] FROM [dbo].[PackagingMaterial] WHERE [PackagingMaterialCode] = 'BINPAL'
 GO
 INSERT INTO [dbo].[Product] ([ProduceId], [VarietyId], [GradeId], [ProductSizeId], [HandlingUnitId], [ProductCode], [ProductDescription], [Weight], [InwardsProduct])
 SELECT v.[ProduceId], v.[VarietyId], g.[GradeId], s.[ProductSizeId], h.[HandlingUnitId], 'APL-80', 'Royal Gala export count 80', 18.5, 1

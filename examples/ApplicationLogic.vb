@@ -37,14 +37,16 @@ Public Module ApplicationLogicExamples
     End Function
 
     ''' <summary>
-    ''' sales-reinvoice: a despatch made as for sales-invoice, then every open despatch invoiced again from its own lines
-    ''' (UpdateExistingDespatchesForInvoicing, which reads them through SalesInvoice.GetDespatchLines).
+    ''' sales-reinvoice: a despatch made as for sales-invoice, with a pallet of the line's packs on it, then every open despatch
+    ''' invoiced again from its own lines (UpdateExistingDespatchesForInvoicing, which reads them through SalesInvoice.GetDespatchLines).
     ''' </summary>
     Public Function SalesReinvoice(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
         Dim despatchId As Integer = MakeSalesDespatch(sysArgs, True)
+        DespatchPackedPallet(sysArgs, despatchId)
         Dim errMsg As String = ""
         Dim ok As Boolean = New SalesInvoiceCreator(sysArgs, Nothing).UpdateExistingDespatchesForInvoicing(errMsg)
         PrintInvoice(sysArgs, despatchId)
+        PrintRows(sysArgs, "SalesInvoiceLineBatchQuantities", "SELECT q.SalesInvoiceLineBatchQuantitiesId, q.SalesInvoiceLineId, q.BatchId, q.Quantity FROM SalesInvoiceLineBatchQuantities q INNER JOIN SalesInvoiceLine l ON l.SalesInvoiceLineID = q.SalesInvoiceLineId INNER JOIN SalesInvoice s ON s.SalesInvioceID = l.SalesInvoiceID WHERE s.DespatchID = @id AND s.DeletedDate > GETDATE()", despatchId)
         If Not ok Then
             Console.Error.WriteLine("UpdateExistingDespatchesForInvoicing: " & errMsg)
             Return 1
@@ -110,6 +112,39 @@ Public Module ApplicationLogicExamples
             lines.Rows.Add(ol.ProductId, CInt(ol.ID), CInt(batch.ID), ol.Quantity, ol.PricePerUnit)
         Next
         Return lines
+    End Function
+
+    ''' <summary>
+    ''' The despatch's order line packed and despatched: a grower's planting and batch, a pack job, a pallet of the line's quantity of packs of its product (10 kg each), its pallet line as the pallet
+    ''' roll-up writes it, and the pallet and packs on the despatch for the line; returns the pallet's id.
+    ''' </summary>
+    Public Function DespatchPackedPallet(ByVal sysArgs As ISystemArguments, ByVal despatchId As Integer) As Integer
+        Dim line As OrderLine = New OrderLine(sysArgs).ListAsOrderLinesByDespatchId(despatchId, Torvovia.Interfaces.Constants.EmptyDateValue).First()
+        Dim palletId As Integer = MakePackedPallet(sysArgs, line.ProductId, CInt(line.Quantity), -1, despatchId, CInt(line.ID))
+        PackingLine.Insert(sysArgs, "DespatchPallet", "DespatchId", despatchId, "PalletId", palletId)
+        Return palletId
+    End Function
+
+    ''' <summary>
+    ''' A pallet of packs of a product (10 kg each) from a grower's batch, packed in a pack job of the given packrun, with its pallet
+    ''' line as the pallet roll-up writes it; each pack on the given despatch for the given order line unless that is -1.
+    ''' </summary>
+    Public Function MakePackedPallet(ByVal sysArgs As ISystemArguments, ByVal productId As Integer, ByVal packs As Integer, ByVal packrunId As Integer,
+                                     Optional ByVal despatchId As Integer = -1, Optional ByVal orderLineId As Integer = -1) As Integer
+        Dim stamp As String = NextStamp()
+        Dim grower As Integer = PackingLine.Insert(sysArgs, "Supplier", "SupplierCode", "G" & stamp, "SupplierDescription", "Grower " & stamp)
+        Dim moduleId As Integer = PackingLine.Insert(sysArgs, "SupplierModule", "SupplierId", grower, "SupplierModuleCode", "M" & stamp)
+        Dim plantingId As Integer = PackingLine.Insert(sysArgs, "Planting", "SupplierModuleId", moduleId, "PlantingCode", "PL" & stamp)
+        Dim batchId As Integer = PackingLine.Insert(sysArgs, "Batch", "BatchCode", "B" & stamp, "PlantingId", plantingId)
+        Dim packJobId As Integer = PackingLine.Insert(sysArgs, "PackJob", "PackrunID", packrunId, "ProductID", productId)
+        Dim palletId As Integer = PackingLine.Insert(sysArgs, "Pallet", "PalletNumber", "9" & stamp, "ProductId", productId)
+        PackingLine.Insert(sysArgs, "PalletLine", "PalletId", palletId, "ProductId", productId, "BatchId", batchId, "PackJobId", packJobId, "Quantity", CDec(packs), "Weight", packs * 10D)
+        For i As Integer = 1 To packs
+            Dim packId As Integer = PackingLine.Insert(sysArgs, "Pack", "PackNumber", stamp & i.ToString("000"), "ProductID", productId, "PackJobID", packJobId,
+                                                       "PlantingID", plantingId, "PalletID", palletId, "Weight", 10D, "BatchId", batchId)
+            If despatchId > 0 Then PackingLine.Insert(sysArgs, "DespatchPack", "DespatchId", despatchId, "PackId", packId, "PalletId", palletId, "DispatchedOrderLineId", orderLineId, "ProductId", productId)
+        Next
+        Return palletId
     End Function
 
     Private Sub PrintInvoice(ByVal sysArgs As ISystemArguments, ByVal despatchId As Integer)
@@ -287,30 +322,38 @@ Public Module ApplicationLogicExamples
 #Region "Costs"
 
     ''' <summary>
-    ''' despatch-costs: a despatch (as for sales-invoice) with a per-unit-sold sundry cost has its cost quantities
-    ''' recalculated (OperationalCostCalculator.RecalculateDespatchOperationalCostByDespatchIds).
+    ''' despatch-costs: a despatch (as for sales-invoice) of a pallet of 12 packs with a per-pack-despatched sundry cost has its
+    ''' cost quantities recalculated (OperationalCostCalculator.RecalculateDespatchOperationalCostByDespatchIds).
     ''' </summary>
     Public Function DespatchCosts(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
         Dim despatchId As Integer = MakeSalesDespatch(sysArgs, True)
-        Save(New DespatchSundryCost(sysArgs) With {.DespatchId = despatchId, .SundryCostTypeId = MakeSundryCostType(sysArgs, ChargeMethod.ChargeMethodIndex.PerUnitSold), .Amount = 0.3D, .Quantity = 1D})
+        DespatchPackedPallet(sysArgs, despatchId)
+        Save(New DespatchSundryCost(sysArgs) With {.DespatchId = despatchId, .SundryCostTypeId = MakeSundryCostType(sysArgs, ChargeMethod.ChargeMethodIndex.DespatchPack), .Amount = 0.3D, .Quantity = 1D})
         Dim result As IMethodResult = New DorleZa.ApplicationLogic.Costs.OperationalCostCalculator(sysArgs).RecalculateDespatchOperationalCostByDespatchIds(New List(Of Integer) From {despatchId})
         PrintRows(sysArgs, "DespatchSundryCost", "SELECT DespatchSundryCostId, SundryCostTypeId, Amount, Quantity FROM DespatchSundryCost WHERE DespatchID = @id", despatchId)
         Return Outcome("RecalculateDespatchOperationalCostByDespatchIds", result)
     End Function
 
     ''' <summary>
-    ''' packrun-costs: a packrun with a per-unit-packed operational cost has its quantities recalculated
-    ''' (OperationalCostCalculator.RecalculatePackrunOperationalCostsByPackrunIds).
+    ''' packrun-costs: a packrun that packed a pallet of 12 packs, with a per-pack-packed operational cost, has its quantities
+    ''' recalculated (OperationalCostCalculator.RecalculatePackrunOperationalCostsByPackrunIds).
     ''' </summary>
     Public Function PackrunCosts(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Dim packrunId As Integer = MakeCostedPackrun(sysArgs)
+        Dim result As IMethodResult = New DorleZa.ApplicationLogic.Costs.OperationalCostCalculator(sysArgs).RecalculatePackrunOperationalCostsByPackrunIds(New List(Of Integer) From {packrunId})
+        PrintRows(sysArgs, "PackrunOperationalCost", "SELECT PackrunOperationalCostId, SundryCostTypeId, Rate, Quantity FROM PackrunOperationalCost WHERE PackrunId = @id", packrunId)
+        Return Outcome("RecalculatePackrunOperationalCostsByPackrunIds", result)
+    End Function
+
+    ''' <summary>A packrun with a per-pack-packed operational cost at 0.20, which packed a pallet of 12 packs; returns its id.</summary>
+    Public Function MakeCostedPackrun(ByVal sysArgs As ISystemArguments) As Integer
         Dim run As New PaymentRun(sysArgs) With {.PaymentRunNumber = "R" & NextStamp()}
         Save(run)
         Dim packrun As New Packrun(sysArgs) With {.FacilityId = MakeFacility(sysArgs), .PaymentRunId = CInt(run.ID)}
         Save(packrun)
-        Save(New PackrunOperationalCost(sysArgs) With {.PackrunId = CInt(packrun.ID), .SundryCostTypeId = MakeSundryCostType(sysArgs, ChargeMethod.ChargeMethodIndex.PerUnitPacked), .Rate = 0.2D})
-        Dim result As IMethodResult = New DorleZa.ApplicationLogic.Costs.OperationalCostCalculator(sysArgs).RecalculatePackrunOperationalCostsByPackrunIds(New List(Of Integer) From {CInt(packrun.ID)})
-        PrintRows(sysArgs, "PackrunOperationalCost", "SELECT PackrunOperationalCostId, SundryCostTypeId, Rate, Quantity FROM PackrunOperationalCost WHERE PackrunId = @id", CInt(packrun.ID))
-        Return Outcome("RecalculatePackrunOperationalCostsByPackrunIds", result)
+        Save(New PackrunOperationalCost(sysArgs) With {.PackrunId = CInt(packrun.ID), .SundryCostTypeId = MakeSundryCostType(sysArgs, ChargeMethod.ChargeMethodIndex.PerPackPacked), .Rate = 0.2D})
+        MakePackedPallet(sysArgs, CInt(MakeProduct(sysArgs, "PR" & NextStamp()).ID), 12, CInt(packrun.ID))
+        Return CInt(packrun.ID)
     End Function
 
     ''' <summary>
@@ -344,12 +387,13 @@ Public Module ApplicationLogicExamples
     End Function
 
     ''' <summary>
-    ''' fob-costs: an order (as for sales-invoice) whose despatch has a percentage-of-sales cost gets the cost stored per
-    ''' pallet line of its sales (FobCalculator.ProcessBatch for the order).
+    ''' fob-costs: an order (as for sales-invoice) whose despatch of a pallet of its 12 packs has a percentage-of-sales cost gets
+    ''' the cost stored per pallet line of its sales (FobCalculator.ProcessBatch for the order).
     ''' </summary>
     Public Function FobCosts(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
         Dim despatch As New Despatch(sysArgs)
         despatch.OpenRecord(MakeSalesDespatch(sysArgs, True)).ThrowIfError()
+        DespatchPackedPallet(sysArgs, CInt(despatch.ID))
         Save(New DespatchSundryCost(sysArgs) With {.DespatchId = CInt(despatch.ID), .SundryCostTypeId = MakeSundryCostType(sysArgs, ChargeMethod.ChargeMethodIndex.PercentageofSales), .Amount = 2D, .Quantity = 1D})
         Dim result As IMethodResult
         Try

@@ -5144,10 +5144,14 @@ FROM [dbo].[DespatchProductSummary] AS S INNER JOIN [dbo].[Product] AS P ON S.Pr
   LEFT OUTER JOIN [dbo].[Planting] AS PL ON B.PlantingId = PL.PlantingId
   LEFT OUTER JOIN [dbo].[SupplierModule] AS M ON PL.SupplierModuleId = M.SupplierModuleId
 GO
--- i25/sales invoicing: SalesInvoice.GetDespatchLines (SalesInvoiceCreator.UpdateExistingDespatchesForInvoicing) reads a despatch's lines.
+-- i25/sales invoicing: SalesInvoice.GetDespatchLines (SalesInvoiceCreator.UpdateExistingDespatchesForInvoicing) reads a despatch's lines:
+-- one row an order line and pallet line of its product on a pallet of the despatch (the packs of a batch it invoices, at the line's price).
 CREATE VIEW [dbo].[vw_DespatchLinesForUpdate] AS
-SELECT OrderLine.DespatchId AS DespatchID, OrderLine.ProductID AS ProductId, Product.FruitPerPack, Product.Weight, OrderLine.Quantity, OrderLine.OrderLineID
-FROM [dbo].[OrderLine] INNER JOIN [dbo].[Product] ON OrderLine.ProductID = Product.ProductId;
+SELECT OrderLine.DespatchId AS DespatchID, OrderLine.ProductID AS ProductId, Product.FruitPerPack, Product.Weight, OrderLine.Quantity, OrderLine.OrderLineID,
+  PalletLine.Quantity AS PackQuantity, OrderLine.PricePerUnit, PalletLine.BatchId
+FROM [dbo].[OrderLine] INNER JOIN [dbo].[Product] ON OrderLine.ProductID = Product.ProductId
+  INNER JOIN [dbo].[DespatchPallet] ON DespatchPallet.DespatchId = OrderLine.DespatchId
+  INNER JOIN [dbo].[PalletLine] ON PalletLine.PalletId = DespatchPallet.PalletId AND PalletLine.ProductId = OrderLine.ProductID;
 GO
 -- issue 24 / B2Be EDI upload (010 B2beEdiExport.ExportEdiFile reads vw_B2beEdiExport): a row per order line of a despatch
 -- and address of the despatching facility's entity (EntityAddressId, the vendor address the export picks by type);
@@ -5454,4 +5458,62 @@ FROM dbo.Pallet pa
   LEFT JOIN dbo.Planting pl ON pl.PlantingId = pk.PlantingID
   LEFT JOIN dbo.SupplierModule sm ON sm.SupplierModuleId = pl.SupplierModuleId
   LEFT JOIN dbo.Supplier s ON s.SupplierId = sm.SupplierId;
+GO
+-- i25/despatch costs (OperationalCostCalculator.RecalculateDespatchOperationalCostByDespatchIds): one row a pallet line of a
+-- pallet on a despatch, with its product's characteristics, packrun (its pack job's) and grower (its batch's planting's supplier,
+-- whose marketer it is); CountOfPacks and WeightOfPacks are the line's quantity and weight.
+CREATE VIEW [dbo].[vw_DespatchCostCalculation] AS
+SELECT PalletLine.PalletId, PalletLine.Quantity AS CountOfPacks, PalletLine.FairTrade, Product.GradeId, Product.BrandID, Product.ProduceId,
+  Product.HandlingUnitId, PalletLine.ProductId, Product.VarietyId, Product.ItemBrandId, Product.FruitLabelId, Product.PackTypeId,
+  Product.ProductGroupID, Product.ProductSizeId, Product.GrowingMethodId, Product.FruitPerPack, Product.TCE, PalletLine.Weight AS WeightOfPacks,
+  PalletLine.HarvestDate, PalletLine.PackDate AS PackedOnDate, PackJob.PackrunID, Supplier.MarketerId, SupplierModule.SupplierId,
+  Planting.SubVarietyId, DespatchPallet.DespatchId AS DespatchID
+FROM [dbo].[DespatchPallet]
+  INNER JOIN [dbo].[PalletLine] ON PalletLine.PalletId = DespatchPallet.PalletId
+  INNER JOIN [dbo].[Product] ON Product.ProductId = PalletLine.ProductId
+  LEFT JOIN [dbo].[PackJob] ON PackJob.PackJobID = PalletLine.PackJobId
+  LEFT JOIN [dbo].[Batch] ON Batch.BatchId = PalletLine.BatchId
+  LEFT JOIN [dbo].[Planting] ON Planting.PlantingId = Batch.PlantingId
+  LEFT JOIN [dbo].[SupplierModule] ON SupplierModule.SupplierModuleId = Planting.SupplierModuleId
+  LEFT JOIN [dbo].[Supplier] ON Supplier.SupplierId = SupplierModule.SupplierId;
+GO
+-- i25/packrun costs (OperationalCostCalculator.RecalculatePackrunOperationalCostsByPackrunIds): one row a pack, with its packrun
+-- (its pack job's) and the packrun its pallet was tipped into, its product's characteristics and grower (its planting's supplier,
+-- whose marketer it is); Expr1 and Expr2, which nothing reads, NULL.
+CREATE VIEW [dbo].[vw_PackrunCostCalculation] AS
+SELECT Pack.PackID, Pack.PalletID AS PalletId, Pack.ProductID AS ProductId, Product.GradeId, Product.BrandID, Product.ProduceId,
+  Product.HandlingUnitId, Product.GrowingMethodId, Product.PackTypeId, Product.VarietyId, Product.ProductSizeId, NULL AS Expr1,
+  Product.ItemBrandId, Product.ProductGroupID, Product.FruitLabelId, Pack.PackedOnDate, Pack.PackJobID, Pallet.TippedPackrunId, Pack.Weight,
+  Pack.HarvestDate, NULL AS Expr2, Product.FruitPerPack, Product.TCE, PackJob.PackrunID, SupplierModule.SupplierId, Supplier.MarketerId,
+  Planting.SubVarietyId
+FROM [dbo].[Pack]
+  INNER JOIN [dbo].[Product] ON Product.ProductId = Pack.ProductID
+  LEFT JOIN [dbo].[Pallet] ON Pallet.PalletId = Pack.PalletID
+  LEFT JOIN [dbo].[PackJob] ON PackJob.PackJobID = Pack.PackJobID
+  LEFT JOIN [dbo].[Planting] ON Planting.PlantingId = Pack.PlantingID
+  LEFT JOIN [dbo].[SupplierModule] ON SupplierModule.SupplierModuleId = Planting.SupplierModuleId
+  LEFT JOIN [dbo].[Supplier] ON Supplier.SupplierId = SupplierModule.SupplierId;
+GO
+-- i25/FOB costs (FobCalculator.ProcessBatch, FobCalculatorDataFetch.FetchNetSales): a pallet line's characteristics, which a
+-- sale-related cost's characteristics are matched against: its product's, its packrun (its pack job's) and tipped packrun
+-- (its pallet's), its grower (its batch's planting's supplier) and season, and the despatch its pallet is on with its order and customer.
+CREATE VIEW [dbo].[vw_PalletLineStoredCostCharacteristics] AS
+SELECT PalletLine.PalletLineId, PalletLine.PalletId, PalletLine.ProductId, Product.BrandID AS BrandId, Supplier.MarketerId, Product.GradeId,
+  Product.GrowingMethodId, Product.PackTypeId, Product.VarietyId, PalletLine.HarvestDate, PalletLine.PackDate AS PackedOnDate,
+  Product.ProductSizeId, Product.ProduceId, Product.ItemBrandId, Product.FruitLabelId, Product.HandlingUnitId, PackJob.PackrunID AS PackrunId,
+  Pallet.TippedPackrunId, SupplierModule.SupplierId, Product.ProductGroupID AS ProductGroupId, Planting.SeasonId, Planting.SubVarietyId,
+  Customer.CustomerGroupID, [Order].CustomerID, Despatch.DespatchDate, [Order].OrderDate, HandlingUnit.HandlingUnitTypeId
+FROM [dbo].[PalletLine]
+  INNER JOIN [dbo].[Product] ON Product.ProductId = PalletLine.ProductId
+  INNER JOIN [dbo].[Pallet] ON Pallet.PalletId = PalletLine.PalletId
+  LEFT JOIN [dbo].[HandlingUnit] ON HandlingUnit.HandlingUnitId = Product.HandlingUnitId
+  LEFT JOIN [dbo].[PackJob] ON PackJob.PackJobID = PalletLine.PackJobId
+  LEFT JOIN [dbo].[Batch] ON Batch.BatchId = PalletLine.BatchId
+  LEFT JOIN [dbo].[Planting] ON Planting.PlantingId = Batch.PlantingId
+  LEFT JOIN [dbo].[SupplierModule] ON SupplierModule.SupplierModuleId = Planting.SupplierModuleId
+  LEFT JOIN [dbo].[Supplier] ON Supplier.SupplierId = SupplierModule.SupplierId
+  LEFT JOIN [dbo].[DespatchPallet] ON DespatchPallet.PalletId = PalletLine.PalletId
+  LEFT JOIN [dbo].[Despatch] ON Despatch.DespatchID = DespatchPallet.DespatchId
+  LEFT JOIN [dbo].[Order] ON [Order].OrderID = Despatch.OrderID
+  LEFT JOIN [dbo].[Customer] ON Customer.CustomerID = [Order].CustomerID;
 GO

@@ -74,6 +74,34 @@ Public Class PackrunOperationalCost
         End Set
     End Property
 
+    Private _packrun As Packrun
+    ''' <summary>
+    ''' The cost's packrun, opened when read (a blank new one for -1); RadQueryBuilder joins a packrun through this property.
+    ''' </summary>
+    Public ReadOnly Property Packrun As Packrun
+        Get
+            If _packrun Is Nothing OrElse CInt(_packrun.ID) <> PackrunId Then
+                _packrun = New Packrun(mSysArgs, mDbTransaction)
+                If PackrunId = -1 Then _packrun.AddNew() Else _packrun.OpenRecord(PackrunId).ThrowIfError()
+            End If
+            Return _packrun
+        End Get
+    End Property
+
+    Private _sundryCostType As SundryCostType
+    ''' <summary>
+    ''' The cost's type, opened when read as Packrun is; RadQueryBuilder joins a sundry cost type through this property.
+    ''' </summary>
+    Public ReadOnly Property SundryCostType As SundryCostType
+        Get
+            If _sundryCostType Is Nothing OrElse CInt(_sundryCostType.ID) <> SundryCostTypeId Then
+                _sundryCostType = New SundryCostType(mSysArgs, mDbTransaction)
+                If SundryCostTypeId = -1 Then _sundryCostType.AddNew() Else _sundryCostType.OpenRecord(SundryCostTypeId).ThrowIfError()
+            End If
+            Return _sundryCostType
+        End Get
+    End Property
+
     Public Property Quantity As Decimal
         Get
             Return CType(mDataRow("Quantity"), Decimal)

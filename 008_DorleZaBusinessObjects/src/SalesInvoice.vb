@@ -1512,7 +1512,7 @@ Public Class SalesInvoice
     Public Function GetDespatchLines(ByVal nDespatchID As Integer) As DataTable
         ' The filter uses the column name DespatchID, so this view must expose a column of
         ' that name. The same applies to the two summary tables below.
-        Dim sqlLines As String = "SELECT DespatchID, ProductId, FruitPerPack, Weight, Quantity, OrderLineID FROM vw_DespatchLinesForUpdate"
+        Dim sqlLines As String = "SELECT DespatchID, ProductId, FruitPerPack, Weight, Quantity, OrderLineID, PackQuantity, PricePerUnit, BatchId FROM vw_DespatchLinesForUpdate"
         Dim db As Microsoft.Practices.EnterpriseLibrary.Data.Database = CType(Me.mSysArgs, Torvovia.Core.SystemArguments).Db
         Dim filterArgs As New List(Of IFilterParameter)
         filterArgs.Add(New FilterParameter(FieldNames.DespatchId, DbType.Int32, nDespatchID))

@@ -326,9 +326,7 @@ Public Module ApplicationLogicExamples
     ''' cost quantities recalculated (OperationalCostCalculator.RecalculateDespatchOperationalCostByDespatchIds).
     ''' </summary>
     Public Function DespatchCosts(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
-        Dim despatchId As Integer = MakeSalesDespatch(sysArgs, True)
-        DespatchPackedPallet(sysArgs, despatchId)
-        Save(New DespatchSundryCost(sysArgs) With {.DespatchId = despatchId, .SundryCostTypeId = MakeSundryCostType(sysArgs, ChargeMethod.ChargeMethodIndex.DespatchPack), .Amount = 0.3D, .Quantity = 1D})
+        Dim despatchId As Integer = MakeCostedDespatch(sysArgs, ChargeMethod.ChargeMethodIndex.DespatchPack, 0.3D, True)
         Dim result As IMethodResult = New DorleZa.ApplicationLogic.Costs.OperationalCostCalculator(sysArgs).RecalculateDespatchOperationalCostByDespatchIds(New List(Of Integer) From {despatchId})
         PrintRows(sysArgs, "DespatchSundryCost", "SELECT DespatchSundryCostId, SundryCostTypeId, Amount, Quantity FROM DespatchSundryCost WHERE DespatchID = @id", despatchId)
         Return Outcome("RecalculateDespatchOperationalCostByDespatchIds", result)
@@ -339,20 +337,20 @@ Public Module ApplicationLogicExamples
     ''' recalculated (OperationalCostCalculator.RecalculatePackrunOperationalCostsByPackrunIds).
     ''' </summary>
     Public Function PackrunCosts(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
-        Dim packrunId As Integer = MakeCostedPackrun(sysArgs)
+        Dim packrunId As Integer = MakeCostedPackrun(sysArgs, True)
         Dim result As IMethodResult = New DorleZa.ApplicationLogic.Costs.OperationalCostCalculator(sysArgs).RecalculatePackrunOperationalCostsByPackrunIds(New List(Of Integer) From {packrunId})
         PrintRows(sysArgs, "PackrunOperationalCost", "SELECT PackrunOperationalCostId, SundryCostTypeId, Rate, Quantity FROM PackrunOperationalCost WHERE PackrunId = @id", packrunId)
         Return Outcome("RecalculatePackrunOperationalCostsByPackrunIds", result)
     End Function
 
-    ''' <summary>A packrun with a per-pack-packed operational cost at 0.20, which packed a pallet of 12 packs; returns its id.</summary>
-    Public Function MakeCostedPackrun(ByVal sysArgs As ISystemArguments) As Integer
+    ''' <summary>A packrun with a per-pack-packed operational cost at 0.20, which packed a pallet of 12 packs when packed; returns its id.</summary>
+    Public Function MakeCostedPackrun(ByVal sysArgs As ISystemArguments, ByVal packed As Boolean) As Integer
         Dim run As New PaymentRun(sysArgs) With {.PaymentRunNumber = "R" & NextStamp()}
         Save(run)
         Dim packrun As New Packrun(sysArgs) With {.FacilityId = MakeFacility(sysArgs), .PaymentRunId = CInt(run.ID)}
         Save(packrun)
         Save(New PackrunOperationalCost(sysArgs) With {.PackrunId = CInt(packrun.ID), .SundryCostTypeId = MakeSundryCostType(sysArgs, ChargeMethod.ChargeMethodIndex.PerPackPacked), .Rate = 0.2D})
-        MakePackedPallet(sysArgs, CInt(MakeProduct(sysArgs, "PR" & NextStamp()).ID), 12, CInt(packrun.ID))
+        If packed Then MakePackedPallet(sysArgs, CInt(MakeProduct(sysArgs, "PR" & NextStamp()).ID), 12, CInt(packrun.ID))
         Return CInt(packrun.ID)
     End Function
 
@@ -392,9 +390,7 @@ Public Module ApplicationLogicExamples
     ''' </summary>
     Public Function FobCosts(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
         Dim despatch As New Despatch(sysArgs)
-        despatch.OpenRecord(MakeSalesDespatch(sysArgs, True)).ThrowIfError()
-        DespatchPackedPallet(sysArgs, CInt(despatch.ID))
-        Save(New DespatchSundryCost(sysArgs) With {.DespatchId = CInt(despatch.ID), .SundryCostTypeId = MakeSundryCostType(sysArgs, ChargeMethod.ChargeMethodIndex.PercentageofSales), .Amount = 2D, .Quantity = 1D})
+        despatch.OpenRecord(MakeCostedDespatch(sysArgs, ChargeMethod.ChargeMethodIndex.PercentageofSales, 2D, True)).ThrowIfError()
         Dim result As IMethodResult
         Try
             result = New DorleZa.ApplicationLogic.StoredCosts.FobCalculator(sysArgs, Nothing).ProcessBatch(New List(Of Integer) From {despatch.OrderId})
@@ -403,6 +399,17 @@ Public Module ApplicationLogicExamples
         End Try
         PrintRows(sysArgs, "PalletLineStoredCost", "SELECT c.PalletLineStoredCostId, c.PalletLineId, c.Quantity, c.Rate FROM PalletLineStoredCost c INNER JOIN DespatchSundryCost d ON d.DespatchSundryCostId = c.UniqueParentId WHERE d.DespatchID = @id", CInt(despatch.ID))
         Return Outcome("ProcessBatch", result)
+    End Function
+
+    ''' <summary>
+    ''' A despatch made as for sales-invoice, with a pallet of its line's 12 packs on it when packed (none otherwise), and a sundry
+    ''' cost of a type charged by the given method, at the given amount, quantity one; returns the despatch's id.
+    ''' </summary>
+    Public Function MakeCostedDespatch(ByVal sysArgs As ISystemArguments, ByVal method As ChargeMethod.ChargeMethodIndex, ByVal amount As Decimal, ByVal packed As Boolean) As Integer
+        Dim despatchId As Integer = MakeSalesDespatch(sysArgs, True)
+        If packed Then DespatchPackedPallet(sysArgs, despatchId)
+        Save(New DespatchSundryCost(sysArgs) With {.DespatchId = despatchId, .SundryCostTypeId = MakeSundryCostType(sysArgs, method), .Amount = amount, .Quantity = 1D})
+        Return despatchId
     End Function
 
     ''' <summary>A sundry cost type charged by the given method, its quantity given by hand or worked out.</summary>

@@ -77,6 +77,79 @@ Public Class ApplicationLogicJobTests
     End Sub
 
     <Fact>
+    Public Sub AReinvoicedDespatchIsInvoicedForThePacksOfEachBatchOnIt()
+        Dim despatchId As Integer = ApplicationLogicExamples.MakeSalesDespatch(_sysArgs, True)
+        Dim palletId As Integer = ApplicationLogicExamples.DespatchPackedPallet(_sysArgs, despatchId)
+        ' Every open despatch is invoiced again; another test's despatch may fail, this one's invoice is checked.
+        Call New SalesInvoiceCreator(_sysArgs, Nothing).UpdateExistingDespatchesForInvoicing("")
+
+        Dim invoiceId As Integer = CInt(_db.Scalar("SELECT SalesInvioceID FROM SalesInvoice WHERE DespatchID = @id AND DeletedDate > GETDATE()", despatchId))
+        Assert.Equal(12D, CDec(_db.Scalar("SELECT SUM(Quantity) FROM SalesInvoiceLine WHERE SalesInvoiceID = @id", invoiceId)))
+        Assert.Equal(8.5D, CDec(_db.Scalar("SELECT MAX(UnitPrice) FROM SalesInvoiceLine WHERE SalesInvoiceID = @id", invoiceId)))
+        Assert.Equal(CInt(_db.Scalar("SELECT BatchId FROM PalletLine WHERE PalletId = @id", palletId)),
+                     CInt(_db.Scalar("SELECT MAX(q.BatchId) FROM SalesInvoiceLineBatchQuantities q INNER JOIN SalesInvoiceLine l ON l.SalesInvoiceLineID = q.SalesInvoiceLineId WHERE l.SalesInvoiceID = @id", invoiceId)))
+    End Sub
+
+    <Fact>
+    Public Sub ReinvoicingNamesADespatchOfAnUnpricedOrder()
+        Dim despatchId As Integer = ApplicationLogicExamples.MakeSalesDespatch(_sysArgs, False)
+        Dim errMsg As String = ""
+        Assert.False(New SalesInvoiceCreator(_sysArgs, Nothing).UpdateExistingDespatchesForInvoicing(errMsg))
+        Assert.Contains(CStr(_db.Scalar("SELECT DespatchRef FROM Despatch WHERE DespatchID = @id", despatchId)) & " - Order must be priced before invoicing", errMsg)
+    End Sub
+
+    <Fact>
+    Public Sub ADespatchCostPerPackIsForThePacksOnTheDespatch()
+        Dim despatchId As Integer = ApplicationLogicExamples.MakeCostedDespatch(_sysArgs, ChargeMethod.ChargeMethodIndex.DespatchPack, 0.3D, True)
+        Dim result As IMethodResult = New DorleZa.ApplicationLogic.Costs.OperationalCostCalculator(_sysArgs).RecalculateDespatchOperationalCostByDespatchIds(New List(Of Integer) From {despatchId})
+        Assert.True(result.IsSuccessful, result.ErrorMessage)
+        Assert.Equal(12D, CDec(_db.Scalar("SELECT Quantity FROM DespatchSundryCost WHERE DespatchID = @id", despatchId)))
+    End Sub
+
+    <Fact>
+    Public Sub ADespatchWithoutPalletsKeepsItsCostQuantity()
+        Dim despatchId As Integer = ApplicationLogicExamples.MakeCostedDespatch(_sysArgs, ChargeMethod.ChargeMethodIndex.DespatchPack, 0.3D, False)
+        Assert.True(New DorleZa.ApplicationLogic.Costs.OperationalCostCalculator(_sysArgs).RecalculateDespatchOperationalCostByDespatchIds(New List(Of Integer) From {despatchId}).IsSuccessful)
+        Assert.Equal(1D, CDec(_db.Scalar("SELECT Quantity FROM DespatchSundryCost WHERE DespatchID = @id", despatchId)))
+    End Sub
+
+    <Fact>
+    Public Sub APackrunCostPerPackIsForThePacksItPacked()
+        Dim packrunId As Integer = ApplicationLogicExamples.MakeCostedPackrun(_sysArgs, True)
+        Dim result As IMethodResult = New DorleZa.ApplicationLogic.Costs.OperationalCostCalculator(_sysArgs).RecalculatePackrunOperationalCostsByPackrunIds(New List(Of Integer) From {packrunId})
+        Assert.True(result.IsSuccessful, result.ErrorMessage)
+        Assert.Equal(12D, CDec(_db.Scalar("SELECT Quantity FROM PackrunOperationalCost WHERE PackrunId = @id", packrunId)))
+    End Sub
+
+    <Fact>
+    Public Sub APackrunThatPackedNothingKeepsItsCostQuantity()
+        Dim packrunId As Integer = ApplicationLogicExamples.MakeCostedPackrun(_sysArgs, False)
+        Assert.True(New DorleZa.ApplicationLogic.Costs.OperationalCostCalculator(_sysArgs).RecalculatePackrunOperationalCostsByPackrunIds(New List(Of Integer) From {packrunId}).IsSuccessful)
+        Assert.Equal(0D, CDec(_db.Scalar("SELECT Quantity FROM PackrunOperationalCost WHERE PackrunId = @id", packrunId)))
+    End Sub
+
+    <Fact>
+    Public Sub APercentageOfSalesCostIsStoredOnThePalletLineOfTheSale()
+        Dim despatchId As Integer = ApplicationLogicExamples.MakeCostedDespatch(_sysArgs, ChargeMethod.ChargeMethodIndex.PercentageofSales, 2D, True)
+        Dim result As IMethodResult = New DorleZa.ApplicationLogic.StoredCosts.FobCalculator(_sysArgs, Nothing).ProcessBatch(
+            New List(Of Integer) From {CInt(_db.Scalar("SELECT OrderID FROM Despatch WHERE DespatchID = @id", despatchId))})
+        Assert.True(result.IsSuccessful, result.ErrorMessage)
+
+        Dim costId As Integer = CInt(_db.Scalar("SELECT DespatchSundryCostId FROM DespatchSundryCost WHERE DespatchID = @id", despatchId))
+        ' 12 packs at 8.50: the sale's total, at the cost's rate of 2.
+        Assert.Equal(102D, CDec(_db.Scalar("SELECT SUM(Quantity) FROM PalletLineStoredCost WHERE UniqueParentId = @id AND CharacteristicParentId = 1", costId)))
+        Assert.Equal(2D, CDec(_db.Scalar("SELECT MAX(Rate) FROM PalletLineStoredCost WHERE UniqueParentId = @id AND CharacteristicParentId = 1", costId)))
+    End Sub
+
+    <Fact>
+    Public Sub AnOrderWithNothingDespatchedStoresNoSalesCost()
+        Dim despatchId As Integer = ApplicationLogicExamples.MakeCostedDespatch(_sysArgs, ChargeMethod.ChargeMethodIndex.PercentageofSales, 2D, False)
+        Assert.True(New DorleZa.ApplicationLogic.StoredCosts.FobCalculator(_sysArgs, Nothing).ProcessBatch(
+            New List(Of Integer) From {CInt(_db.Scalar("SELECT OrderID FROM Despatch WHERE DespatchID = @id", despatchId))}).IsSuccessful)
+        Assert.Equal(0, CInt(_db.Scalar("SELECT COUNT(*) FROM PalletLineStoredCost c INNER JOIN DespatchSundryCost d ON d.DespatchSundryCostId = c.UniqueParentId WHERE d.DespatchID = @id", despatchId)))
+    End Sub
+
+    <Fact>
     Public Sub AProcessedPoolPaysItsGrowerPerProductLessThePoolCost()
         Dim costFields As New List(Of PaymentPoolHelper.CustomCost)
         Dim data As DataTable = Nothing

@@ -276,6 +276,9 @@ Public Module ApplicationLogicExamples
             DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.ReturnInwardsPalletTransaction, errMsg)
         PrintRows(sysArgs, "Pallet", "SELECT PalletId, PalletNumber, PalletStatusId, FacilityId, InwardsReceiptId FROM Pallet WHERE PalletId = @id", palletId)
         PrintRows(sysArgs, "Pack", "SELECT PackID, PackNumber, PackStatusID, PalletID, FacilityId FROM Pack WHERE PalletID = @id", palletId)
+        PrintRows(sysArgs, "TransPallet", "SELECT TransPalletID, TransHeaderID, PalletStatusID, FacilityId, InwardsReceiptId FROM TransPallet WHERE PalletID = @id", palletId)
+        PrintRows(sysArgs, "TransPack", "SELECT TransPackID, TransHeaderID, PackID, PackStatusID, FacilityId, InwardsReceiptId FROM TransPack WHERE PalletID = @id", palletId)
+        PrintRows(sysArgs, "PalletLine", "SELECT PalletLineId, ProductId, Quantity FROM PalletLine WHERE PalletId = @id", palletId)
         If Not ok Then
             Console.Error.WriteLine("ReturnInwardsPallets: " & errMsg)
             Return 1

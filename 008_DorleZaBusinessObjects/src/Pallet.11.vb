@@ -79,7 +79,7 @@ Partial Public Class Pallet
 
     Public Function RecalculateWriteOffPalletLines(palletId As Integer, trans As Common.DbTransaction) As IMethodResult
         Return Task.Run(Function() As Task(Of IMethodResult)
-                            Return Nothing
+                            Return RecalculateWriteOffPalletLinesAsync(palletId, trans)
                         End Function).GetAwaiter().GetResult()
     End Function
 

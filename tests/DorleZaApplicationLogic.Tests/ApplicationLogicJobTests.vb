@@ -185,6 +185,23 @@ Public Class ApplicationLogicJobTests
     End Sub
 
     <Fact>
+    Public Sub AReturnedPalletAndItsPacksAreAtTheDockDoorOnTheReceipt()
+        Dim packIds As New List(Of Integer)
+        Dim facilityId, receiptId As Integer
+        Dim palletId As Integer = ApplicationLogicExamples.MakeInstorePallet(_sysArgs, packIds, facilityId, receiptId)
+        Dim errMsg As String = ""
+        Assert.True(New DorleZa.ApplicationLogic.StockReturns.StockReturnHelper(_sysArgs).ReturnInwardsPallets(
+            New Dictionary(Of Integer, IEnumerable(Of Integer)) From {{palletId, packIds}}, receiptId, facilityId,
+            DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.ReturnInwardsPalletTransaction, errMsg), errMsg)
+
+        Assert.Equal(CInt(PalletStatus.PalletStatusIndex.ReturnedDockDoor), CInt(_db.Scalar("SELECT PalletStatusId FROM Pallet WHERE PalletId = @id", palletId)))
+        ' Both packs returned (PackStatus Returned, 14) at the dock door (facility -1).
+        Assert.Equal(2, CInt(_db.Scalar("SELECT COUNT(*) FROM Pack WHERE PalletID = @id AND PackStatusID = 14 AND FacilityId = -1", palletId)))
+        Assert.Equal(receiptId, CInt(_db.Scalar("SELECT MAX(InwardsReceiptId) FROM TransPack WHERE PalletID = @id", palletId)))
+        Assert.Equal(2D, CDec(_db.Scalar("SELECT SUM(Quantity) FROM PalletLine WHERE PalletId = @id", palletId)))
+    End Sub
+
+    <Fact>
     Public Sub OnlyAnInstorePalletIsReturned()
         Dim packIds As New List(Of Integer)
         Dim palletId As Integer = ApplicationLogicExamples.MakeWrittenOffPallet(_sysArgs, packIds)

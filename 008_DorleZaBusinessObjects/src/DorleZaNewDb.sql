@@ -5563,3 +5563,33 @@ BEGIN
   FROM @Pallets
 END
 GO
+-- write-off pallet lines (Pallet.RecalculateWriteOffPalletLines after packs are written off or reinstated; the pallet stock
+-- data source of ReportDataFactory reads them beside PalletLine): a pallet's written-off packs that are not deleted, rolled up
+-- as sp_BulkUpdatePalletLines rolls up its other packs.
+CREATE TABLE [dbo].[WriteOffPalletLine] (
+  [WriteOffPalletLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PalletId] INT DEFAULT -1, [ProductId] INT DEFAULT -1,
+  [BatchId] INT DEFAULT -1, [PackJobId] INT DEFAULT -1, [PackrunQcLotId] INT DEFAULT -1,
+  [PickerId] INT DEFAULT -1, [PickRateId] INT DEFAULT -1, [FieldPackQualityId] INT DEFAULT -1,
+  [PackDate] DATETIME DEFAULT '20991231', [DisplayUntilDate] DATETIME DEFAULT '20991231',
+  [BestBeforeDate] DATETIME DEFAULT '20991231', [HarvestDate] DATETIME DEFAULT '20991231',
+  [Quantity] DECIMAL(18,4) DEFAULT 0.0, [Weight] DECIMAL(18,4) DEFAULT 0.0,
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [FairTrade] BIT DEFAULT 0, [SupplierInwardsReceiptId] INT DEFAULT 0
+)
+GO
+CREATE PROCEDURE [dbo].[sp_UpdateWriteOffPalletLines] @PalletId INT AS
+BEGIN
+  DELETE FROM [dbo].[WriteOffPalletLine] WHERE [PalletId] = @PalletId
+  INSERT INTO [dbo].[WriteOffPalletLine] ([PalletId], [ProductId], [BatchId], [PackJobId], [PackrunQcLotId], [PickerId], [PickRateId],
+    [FieldPackQualityId], [PackDate], [DisplayUntilDate], [BestBeforeDate], [HarvestDate], [Quantity], [Weight], [FairTrade],
+    [SupplierInwardsReceiptId])
+  SELECT p.[PalletID], p.[ProductID], p.[BatchId], p.[PackJobID], p.[PackrunQcLotId], p.[PickerId], p.[PickRateId],
+    p.[FieldPackQualityId], CAST(p.[PackedOnDate] AS DATE), p.[DisplayUntilDate], p.[BestBeforeDate], p.[HarvestDate], COUNT(*),
+    SUM(p.[Weight]), p.[FairTrade], CASE WHEN pa.[InwardsReceiptId] > 0 THEN pa.[InwardsReceiptId] ELSE 0 END
+  FROM [dbo].[Pack] p
+    JOIN [dbo].[Pallet] pa ON pa.[PalletId] = p.[PalletID]
+  WHERE p.[PalletID] = @PalletId AND p.[DeletedDate] > GETDATE() AND p.[PackStatusID] = 6
+  GROUP BY p.[PalletID], p.[ProductID], p.[BatchId], p.[PackJobID], p.[PackrunQcLotId], p.[PickerId], p.[PickRateId],
+    p.[FieldPackQualityId], CAST(p.[PackedOnDate] AS DATE), p.[DisplayUntilDate], p.[BestBeforeDate], p.[HarvestDate], p.[FairTrade],
+    pa.[InwardsReceiptId]
+END
+GO

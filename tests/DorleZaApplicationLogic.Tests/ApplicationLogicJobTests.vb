@@ -214,6 +214,19 @@ Public Class ApplicationLogicJobTests
     End Sub
 
     <Fact>
+    Public Sub AReinstatedPalletHasItsPacksInstoreAgainAndRolledUp()
+        Dim packIds As New List(Of Integer)
+        Dim palletId As Integer = ApplicationLogicExamples.MakeWrittenOffPallet(_sysArgs, packIds)
+        Dim result As IMethodResult = New DorleZa.ApplicationLogic.ReinstatePacks.ReinstatePackHelper(_sysArgs, Nothing).ReinstatePallet(palletId, packIds)
+        Assert.True(result.IsSuccessful, result.ErrorMessage)
+
+        Assert.Equal(3, CInt(_db.Scalar("SELECT COUNT(*) FROM Pack WHERE PalletID = @id AND PackStatusID = 2", palletId)))
+        Assert.Equal(0, CInt(_db.Scalar("SELECT COUNT(*) FROM WriteOffPack WHERE PalletId = @id AND DeletedDate > GETDATE()", palletId)))
+        Assert.Equal(3D, CDec(_db.Scalar("SELECT SUM(Quantity) FROM PalletLine WHERE PalletId = @id", palletId)))
+        Assert.Equal(0, CInt(_db.Scalar("SELECT COUNT(*) FROM WriteOffPalletLine WHERE PalletId = @id", palletId)))
+    End Sub
+
+    <Fact>
     Public Sub APalletThatDoesNotExistIsNotReinstated()
         Assert.False(New DorleZa.ApplicationLogic.ReinstatePacks.ReinstatePackHelper(_sysArgs, Nothing).ReinstatePallet(99999, New List(Of Integer) From {1}).IsSuccessful)
     End Sub

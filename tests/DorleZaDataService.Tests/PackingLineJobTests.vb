@@ -80,15 +80,23 @@ Partial Public Class HostedServiceTests
         Assert.Equal(2, packs.Count)
         Assert.All(packs, Sub(p) Assert.Equal(job.ProductId, p.ProductId))
         ' The labels go out on a background task after the answer, one StarNet job a pack: the printer's
-        ' number, an online label, the label template; no field values, since nothing fills the labels'
-        ' FormattedLabelData that StarNetPrintingService sends.
+        ' number, an online label, the label template, then the pack's label fields (its grade, count, packrun's
+        ' start as pack date, packrun, net weight among them).
         For wait As Integer = 1 To 60
             If IO.Directory.GetFiles(_host.LabelFolder).Length >= packs.Count Then Exit For
             Threading.Thread.Sleep(500)
         Next
         Dim sent As String() = IO.Directory.GetFiles(_host.LabelFolder).Select(Function(f) IO.File.ReadAllText(f)).ToArray()
         Assert.Equal(packs.Count, sent.Length)
-        Assert.All(sent, Sub(label) Assert.Equal(ChrW(2) & $"1|1|{template.ID}|||" & ChrW(3), label))
+        Dim run As New Packrun(args)
+        HostedServiceFixture.Succeeded(run.OpenRecord(job.PackrunId))
+        For Each label In sent
+            Assert.StartsWith(ChrW(2) & $"1|1|{template.ID}|||", label)
+            Dim fields As String() = label.TrimEnd(ChrW(3)).Split("|"c).Skip(5).ToArray()
+            Assert.Equal({"CHOICE", "/1"}, fields.Take(2))
+            Assert.Contains(run.StartDateTime.ToString("dd/MM/yy"), fields)
+            Assert.Contains("18", fields)
+        Next
 
         Assert.False(_host.Service.RequestPrintJob(999999, CInt(job.ID), 1, errMsg, 1, 0D))
         Assert.NotEmpty(errMsg)

@@ -42,12 +42,13 @@ Public Class StarNetPrintingService
 #Region "Methods"
 
     ''' <summary>
-    ''' Each label is sent to the printer numbered by the settings' EvdaNiaId, in the label's template format.
+    ''' Each label is sent to the printer numbered by the settings' EvdaNiaId, in the label's template format, with
+    ''' its tag values (LabelData, as the label definitions fill it) in the order they were added.
     ''' </summary>
     Public Sub PrintBatchLabels(ByVal sysArgs As ISystemArguments, ByVal labels As List(Of ILabelData), ByVal labelPrinterSettings As LabelPrinterSettings) Implements IPrintingService.PrintBatchLabels
         Connect()
         For Each label As ILabelData In labels
-            PrintValues(label.FormattedLabelData.Values.ToList, CInt(labelPrinterSettings.EvdaNiaId), label.TemplateID)
+            PrintValues(label.LabelData.Values.ToList, CInt(labelPrinterSettings.EvdaNiaId), label.TemplateID)
         Next
     End Sub
 
@@ -56,7 +57,7 @@ Public Class StarNetPrintingService
     ''' </summary>
     Public Sub PrintOnlineLabels(ByVal sysArgs As ISystemArguments, ByVal labels As List(Of ILabelData), ByVal printingStationAreaCache As PrintingStationAreaCacheItem, ByVal printJobData As ILBLData) Implements IPrintingService.PrintOnlineLabels
         For Each label As ILabelData In labels
-            mPrinter.Print(label.FormattedLabelData.Values.ToList, CType(printJobData, LBLDataEvdania), mSendAsync)
+            mPrinter.Print(label.LabelData.Values.ToList, CType(printJobData, LBLDataEvdania), mSendAsync)
         Next
     End Sub
 

@@ -217,7 +217,8 @@ Public Class DorleZaConstants
     ''' AddToReworkRun
     ''' (Pack.AddPackToReworkRun) is the ReworkPack that Process_ReworkPack checks for, and PalletReworkPallet, which
     ''' Process sends to that handler, is ReworkPack too. PalletsRework (Pallet.ReworkPallet) is the PalletTypeRework that
-    ''' Process handles.
+    ''' Process handles. AmendPalletWeight (Pallet.UpdateWeight, a pallet's gross weight spread over its packs) is the
+    ''' PalletDespatchWeightAdjustment that Process sends to Process_PalletWeightAdjustment as a gross weight.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -237,7 +238,7 @@ Public Class DorleZaConstants
         AmendPallet = 113
         AmendPalletLineWeight = 114
         AmendPalletNETWeight = 115
-        AmendPalletWeight = 116
+        AmendPalletWeight = PalletDespatchWeightAdjustment
         BinDeletion = 2
         BinReceipt = 3
         BinReturn = 117

@@ -33,6 +33,39 @@ Partial Public Class HostedServiceTests
     End Sub
 
     <Fact>
+    Public Sub PalletWeightIsSpreadOverThePacksLessTheTaresAndAnUnknownPalletRefused()
+        Dim args = _host.App.SysArgs
+        ' An instore pallet of an inwards product whose produce requires inwards weights, on a pallet type of tare 20, with two packs.
+        Dim job As PackJob = NewPackJob()
+        Dim produce As New Produce(args) With {.ProduceCode = $"W{job.ProductId}", .DescriptionField = "Kiwifruit",
+            .PaymentMethodId = PaymentMethod.PaymentMethodIndex.Kg, .RequiresInwardsWeights = True}
+        HostedServiceFixture.Succeeded(produce.SaveRecord())
+        HostedServiceFixture.Succeeded(job.Product.OpenRecord(job.ProductId))
+        job.Product.InwardsProduct = True
+        job.Product.ProduceId = CInt(produce.ID)
+        HostedServiceFixture.Succeeded(job.Product.SaveRecord())
+        Dim type As New PalletType(args) With {.PalletTypeCode = $"T{job.ProductId}", .PalletTypeDescription = "Bin", .TareWeight = 20D}
+        HostedServiceFixture.Succeeded(type.SaveRecord())
+        Dim allowMixed As Boolean, palletId As Integer
+        Dim number As String = _host.Service.CreateNewPallet(allowMixed, palletId, "scale1", CInt(type.ID), _host.FacilityId)
+        Dim errMsg As String = ""
+        For i As Integer = 1 To 2
+            HostedServiceFixture.Succeeded(New Pack(args) With {.PalletId = palletId}.CreatePacks(job, errMsg, Nothing, PackStatus.PackStatusIndex.Instore))
+        Next
+        Dim pallet As New Pallet(args)
+        HostedServiceFixture.Succeeded(pallet.OpenRecord(palletId))
+        pallet.PalletStatusId = PalletStatus.PalletStatusIndex.Instore
+        pallet.ProductId = job.ProductId
+        pallet.PalletTypeId = CInt(type.ID)
+        HostedServiceFixture.Succeeded(pallet.SaveRecord())
+
+        Assert.Equal("", _host.Service.UpdatePalletWeight(number, 100D, Nothing))
+        Dim packs = New Pack(args).ListAsPacks(New Pack.FilterArguments With {.PalletId = palletId})
+        Assert.Equal({40D, 40D}, packs.Select(Function(p) p.Weight))
+        Assert.StartsWith("Error opening pallet NOPAL1:", _host.Service.UpdatePalletWeight("NOPAL1", 100D, Nothing))
+    End Sub
+
+    <Fact>
     Public Sub BinReceiptingCreatesAReceiptWithTheNextReceiptNumberAndRefusesOneWithoutSupplier()
         Registry.AppReg(_host.App.SysArgs).NextReceiptNumber = "500"
         Dim grower As New Supplier(_host.App.SysArgs) With {.SupplierCode = "G1", .DescriptionField = "Grower One"}
@@ -51,13 +84,24 @@ Partial Public Class HostedServiceTests
     End Sub
 
     <Fact>
-    Public Sub ReworkOpensARunAndRefusesToWasteAnUnknownPack()
+    Public Sub ReworkOpensARunAddsAnInstorePackAndRefusesToWasteAnUnknownPack()
         Dim runId As Integer = _host.Service.CreateReworkRun()
         Dim run As New ReworkRun(_host.App.SysArgs)
         HostedServiceFixture.Succeeded(run.OpenRecord(runId))
         Assert.Equal("1", run.ReworkRunCode)
         Assert.False(run.Completed)
         Assert.ThrowsAny(Of ServiceModel.FaultException)(Sub() _host.Service.WastePack(runId, "NOPACK1"))
+
+        ' An instore pack joins the run, not yet processed; the same pack again, and an unknown one, are refused.
+        Dim errMsg As String = "", pack As Pack = Nothing
+        HostedServiceFixture.Succeeded(New Pack(_host.App.SysArgs).CreatePacks(NewPackJob(), errMsg, pack, PackStatus.PackStatusIndex.Instore))
+        Assert.True(_host.Service.AddPackToReworkRun(pack.LookupField, runId))
+        Dim onRun = New ReworkRunPack(_host.App.SysArgs).ListAsReworkRunPacksByReworkRunId(runId, Torvovia.Interfaces.Constants.EmptyDateValue)
+        Assert.Equal({CInt(pack.ID)}, onRun.Select(Function(p) p.PackId))
+        Assert.Equal(ReworkResult.ReworkResultIndex.Unprocessed, CType(onRun(0).ReworkResultId, ReworkResult.ReworkResultIndex))
+        Assert.ThrowsAny(Of ServiceModel.FaultException)(Sub() _host.Service.AddPackToReworkRun(pack.LookupField, runId))
+        Assert.ThrowsAny(Of ServiceModel.FaultException)(Sub() _host.Service.AddPackToReworkRun("NOPACK1", runId))
+        Assert.Single(New ReworkRunPack(_host.App.SysArgs).ListAsReworkRunPacksByReworkRunId(runId, Torvovia.Interfaces.Constants.EmptyDateValue))
     End Sub
 
     <Fact>

@@ -219,6 +219,9 @@ Public Class DorleZaConstants
     ''' Process sends to that handler, is ReworkPack too. PalletsRework (Pallet.ReworkPallet) is the PalletTypeRework that
     ''' Process handles. AmendPalletWeight (Pallet.UpdateWeight, a pallet's gross weight spread over its packs) is the
     ''' PalletDespatchWeightAdjustment that Process sends to Process_PalletWeightAdjustment as a gross weight.
+    ''' CreateOrAmendPalletTemperature and RemovePalletTemperatureValue (Pallet.CreatePalletTemperatures) are the
+    ''' PalletTemperatureChange and PalletDespatchTemperature that Process sends to Process_ChangePalletTemperature,
+    ''' which writes a pallet's temperature of a type, or removes it for the second (its [remove] flag).
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -264,7 +267,7 @@ Public Class DorleZaConstants
         CreateEmptyBin = 136
         CreateIntercoDespatch = 137
         CreateInventory = 138
-        CreateOrAmendPalletTemperature = 139
+        CreateOrAmendPalletTemperature = PalletTemperatureChange
         CreatePackaging = 140
         CreatePacks = NewPack
         CreatePallet = NewPallet
@@ -491,7 +494,7 @@ Public Class DorleZaConstants
         RemoveFromReworkRun = 345
         RemoveIndicatorFromPallet = 346
         RemovePalletFromTruck = 347
-        RemovePalletTemperatureValue = 348
+        RemovePalletTemperatureValue = PalletDespatchTemperature
         Repack_Pallet = 349
         RepackHandlingUnitStore = 350
         Retip_Pack = 20

@@ -66,6 +66,52 @@ Partial Public Class HostedServiceTests
     End Sub
 
     <Fact>
+    Public Sub PalletTemperaturesAreListedWrittenAndRemovedAndAnUnknownPalletRefused()
+        Dim args = _host.App.SysArgs
+        ' A pallet of a product on a pallet type whose temperature set holds one type, "Pulp".
+        Dim tempSet As New TemperatureSet(args) With {.Code = "TS1", .Description = "Coolstore"}
+        HostedServiceFixture.Succeeded(tempSet.SaveRecord())
+        Dim pulp As New TemperatureType(args) With {.Code = "PULP", .Description = "Pulp", .Initial = "P", .SortOrder = 1}
+        HostedServiceFixture.Succeeded(pulp.SaveRecord())
+        HostedServiceFixture.Succeeded(New TemperatureSetToTemperatureType(args) With {.TemperatureSetId = CInt(tempSet.ID), .TemperatureTypeId = CInt(pulp.ID)}.SaveRecord())
+        Dim type As New PalletType(args) With {.PalletTypeCode = "TMP", .PalletTypeDescription = "Chilled", .TemperatureSetId = CInt(tempSet.ID)}
+        HostedServiceFixture.Succeeded(type.SaveRecord())
+        Dim allowMixed As Boolean, palletId As Integer
+        Dim number As String = _host.Service.CreateNewPallet(allowMixed, palletId, "station1", CInt(type.ID), _host.FacilityId)
+        Dim pallet As New Pallet(args)
+        HostedServiceFixture.Succeeded(pallet.OpenRecord(palletId))
+        pallet.ProductId = NewPackJob().ProductId
+        HostedServiceFixture.Succeeded(pallet.SaveRecord())
+
+        Registry.AppReg(args).EnableTemperatures = True
+        Try
+            Assert.True(_host.Service.EnableTemperatures())
+            ' The set's type to enter, a value written, then amended, then removed.
+            Dim temps As DataTable = _host.Service.GetPalletTemperatureDt(number)
+            Assert.Equal({"Pulp"}, temps.AsEnumerable().Select(Function(r) CStr(r("Description"))))
+            Assert.True(IsDBNull(temps.Rows(0)("PalletTemperatureId")))
+            temps.Rows(0)("TemperatureValues") = 1.5D
+            Assert.Equal("", _host.Service.CreatePalletTemperatures(number, temps))
+            temps = _host.Service.GetPalletTemperatureDt(number)
+            Assert.Equal(1.5D, CDec(temps.Rows(0)("TemperatureValues")))
+            temps.Rows(0)("TemperatureValues") = 0.5D
+            Assert.Equal("", _host.Service.CreatePalletTemperatures(number, temps))
+            Dim stored = New PalletTemperature(args).ListAsPalletTemperaturesByPalletId(palletId, Torvovia.Interfaces.Constants.EmptyDateValue)
+            Assert.Equal({0.5D}, stored.Select(Function(t) t.TemperatureValues))
+            temps.Rows(0)("TemperatureValues") = DBNull.Value
+            Assert.Equal("", _host.Service.CreatePalletTemperatures(number, temps))
+            Assert.Empty(New PalletTemperature(args).ListAsPalletTemperaturesByPalletId(palletId, Torvovia.Interfaces.Constants.EmptyDateValue))
+
+            Assert.ThrowsAny(Of ServiceModel.FaultException)(Sub() _host.Service.GetPalletTemperatureDt("NOPAL1"))
+            temps.Rows(0)("PalletTemperatureId") = DBNull.Value
+            temps.Rows(0)("TemperatureValues") = 1D
+            Assert.StartsWith("Error opening pallet NOPAL1:", _host.Service.CreatePalletTemperatures("NOPAL1", temps))
+        Finally
+            Registry.AppReg(args).EnableTemperatures = False
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub BinReceiptingCreatesAReceiptWithTheNextReceiptNumberAndRefusesOneWithoutSupplier()
         Registry.AppReg(_host.App.SysArgs).NextReceiptNumber = "500"
         Dim grower As New Supplier(_host.App.SysArgs) With {.SupplierCode = "G1", .DescriptionField = "Grower One"}

@@ -193,6 +193,43 @@ Partial Public Class HostedServiceTests
     End Sub
 
     <Fact>
+    Public Sub BinPrintJobFillsANewPalletOfThePackJobAndRefusesAPausedJob()
+        Dim args = _host.App.SysArgs
+        ' A pack job whose bins (a pallet type) hold three packs of its product.
+        Dim job As PackJob = NewPackJob()
+        Dim bins As New PalletType(args) With {.PalletTypeCode = $"B{job.ProductId}", .PalletTypeDescription = "Field bin"}
+        HostedServiceFixture.Succeeded(bins.SaveRecord())
+        HostedServiceFixture.Succeeded(New ProductToPalletType(args) With {.ProductId = job.ProductId, .PalletTypeId = CInt(bins.ID), .UnitsPerPallet = 3D}.SaveRecord())
+        job.PalletTypeId = CInt(bins.ID)
+        job.UnitsPerPallet = 3
+        HostedServiceFixture.Succeeded(job.SaveRecord())
+        ' A station area without a printer: the bin's card goes to the user's pallet card printer, of which there is none.
+        Dim area As New PrintingStationArea(args) With {.PrintingStationAreaName = "Bin line"}
+        HostedServiceFixture.Succeeded(area.SaveRecord())
+
+        Dim errMsg As String = ""
+        Assert.True(_host.Service.RequestBinPrintJob(CInt(area.ID), CInt(job.ID), 1, errMsg, 0D), errMsg)
+        ' The job is given a new pallet, which its packs fill on a background task after the answer.
+        HostedServiceFixture.Succeeded(job.OpenRecord(CInt(job.ID)))
+        Assert.True(job.PalletId > 0)
+        Dim packs As List(Of Pack) = Nothing
+        For wait As Integer = 1 To 60
+            packs = New Pack(args).ListAsPacks(New Pack.FilterArguments With {.PalletId = job.PalletId})
+            If packs.Count >= 3 Then Exit For
+            Threading.Thread.Sleep(500)
+        Next
+        Assert.Equal(3, packs.Count)
+        Assert.All(packs, Sub(p) Assert.Equal(CInt(job.ID), p.PackJobId))
+        Assert.Equal(3, _host.Service.LoadPackjobPackCount(CInt(job.ID)))
+        Assert.Equal(0, _host.Service.LoadPackjobPackCount(999999))
+
+        job.Paused = True
+        HostedServiceFixture.Succeeded(job.SaveRecord())
+        Assert.False(_host.Service.RequestBinPrintJob(CInt(area.ID), CInt(job.ID), 1, errMsg, 0D))
+        Assert.Equal("Cannot print label, packjob is currently paused.", errMsg)
+    End Sub
+
+    <Fact>
     Public Sub TippingRefusesABinAlreadyTippedAndAnUnknownBin()
         Dim job As PackJob = NewPackJob()
         Dim allowMixed As Boolean, binId As Integer

@@ -127,6 +127,14 @@ Partial Public Class HostedServiceTests
         Assert.Equal("501", Registry.AppReg(_host.App.SysArgs).NextReceiptNumber.ToString())
         Assert.Equal("Could not create Inwards Receipt: Supplier must be specified for receipt type 'From Supplier'.",
             _host.Service.CreateNewReceipt(receiptId, -1, Today, receiptNumber, _host.FacilityId, "", "", "", -1, -1, -1, Today, True))
+
+        ' A handheld's offline receipt data is staged, unprocessed, against its receipt; an unknown receipt's against none.
+        Assert.Equal("", _host.Service.UploadReceiptData("<Receipt><Bin>B1</Bin></Receipt>", "500"))
+        Assert.Equal("", _host.Service.UploadReceiptData("<Receipt />", "NORECEIPT"))
+        Dim staged = New OfflineReceiptSyncStaging(_host.App.SysArgs).ListAsOfflineReceiptSyncStagings()
+        Assert.Equal({(receiptId, "<Receipt><Bin>B1</Bin></Receipt>"), (-1, "<Receipt />")},
+            staged.OrderBy(Function(r) CInt(r.ID)).Select(Function(r) (r.InwardsReceiptId, r.SerializedXmlData)))
+        Assert.All(staged, Sub(r) Assert.Equal(OfflineReceiptSyncStatus.OfflineReceiptSyncStatusIndex.SyncUnprocessed, CType(r.OfflineReceiptSyncStatusId, OfflineReceiptSyncStatus.OfflineReceiptSyncStatusIndex)))
     End Sub
 
     <Fact>

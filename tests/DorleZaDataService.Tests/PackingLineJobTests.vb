@@ -138,6 +138,41 @@ Partial Public Class HostedServiceTests
     End Sub
 
     <Fact>
+    Public Sub PickerBinsSyncMakesTheSheetsReceiptAndReportsABinWithoutAPrintedBinCard()
+        Registry.AppReg(_host.App.SysArgs).NextReceiptNumber = "700"
+        Dim grower As New Supplier(_host.App.SysArgs) With {.SupplierCode = "G7", .DescriptionField = "Grower Seven"}
+        HostedServiceFixture.Succeeded(grower.SaveRecord())
+        ' A picker sheet not yet synced: its receipt header, then one bin on it.
+        Dim receiptDt As New DataTable("Receipt")
+        For Each c In {"Number", "SupplierId", "FacilityId", "ExternalLoadNumber", "TransportCompanyId", "IntendedRunTypeId"}
+            receiptDt.Columns.Add(c, GetType(String))
+        Next
+        receiptDt.Rows.Add("<Unsynced>", grower.ID.ToString(), _host.FacilityId.ToString(), "SHEET7", "-1", "-1")
+        Dim noPallets As DataTable = Nothing
+        Assert.Equal("", _host.Service.SyncPickerBins(receiptDt, Nothing, Today, noPallets, Nothing))
+        Assert.Equal("700", receiptDt.Rows(0)("Number"))
+        Dim receipt As New InwardsReceipt(_host.App.SysArgs)
+        HostedServiceFixture.Succeeded(receipt.OpenRecordByInwardsReceiptNumber("700"))
+        Assert.Equal(CInt(grower.ID), receipt.SupplierId)
+        Assert.Equal("SHEET7", receipt.ExternalLoadNumber)
+
+        ' The synced sheet's bin 1299999: no bin card was printed for it, so it is reported back and not made.
+        Dim palletDt As New DataTable("Pallets")
+        For Each c In {"PalletNumber", "Packs", "PalletWeight", "PickRateId", "Success", "ErrorMsg", "ProductDescription"}
+            palletDt.Columns.Add(c, GetType(String))
+        Next
+        palletDt.Rows.Add("1299999", "1", "0", "-1")
+        Assert.Equal("", _host.Service.SyncPickerBins(receiptDt, Nothing, Today, palletDt, Nothing))
+        Assert.Equal("False", palletDt.Rows(0)("Success"))
+        Assert.StartsWith("Error opening print job for bin card 1299999:", CStr(palletDt.Rows(0)("ErrorMsg")))
+        Dim bin As New Pallet(_host.App.SysArgs)
+        Assert.NotEqual(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success, bin.OpenRecordByPalletNumber("1299999").Result)
+        ' An unknown sheet's receipt is refused.
+        receiptDt.Rows(0)("Number") = "NORECEIPT"
+        Assert.Equal("Error opening inwards receipt NORECEIPT", _host.Service.SyncPickerBins(receiptDt, Nothing, Today, palletDt, Nothing))
+    End Sub
+
+    <Fact>
     Public Sub ReworkOpensARunAddsAnInstorePackAndRefusesToWasteAnUnknownPack()
         Dim runId As Integer = _host.Service.CreateReworkRun()
         Dim run As New ReworkRun(_host.App.SysArgs)

@@ -217,7 +217,11 @@ Public Class DorleZaConstants
     ''' AddToReworkRun
     ''' (Pack.AddPackToReworkRun) is the ReworkPack that Process_ReworkPack checks for, and PalletReworkPallet, which
     ''' Process sends to that handler, is ReworkPack too. PalletsRework (Pallet.ReworkPallet) is the PalletTypeRework that
-    ''' Process handles.
+    ''' Process handles. AmendPalletWeight (Pallet.UpdateWeight, a pallet's gross weight spread over its packs) is the
+    ''' PalletDespatchWeightAdjustment that Process sends to Process_PalletWeightAdjustment as a gross weight.
+    ''' CreateOrAmendPalletTemperature and RemovePalletTemperatureValue (Pallet.CreatePalletTemperatures) are the
+    ''' PalletTemperatureChange and PalletDespatchTemperature that Process sends to Process_ChangePalletTemperature,
+    ''' which writes a pallet's temperature of a type, or removes it for the second (its [remove] flag).
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -237,7 +241,7 @@ Public Class DorleZaConstants
         AmendPallet = 113
         AmendPalletLineWeight = 114
         AmendPalletNETWeight = 115
-        AmendPalletWeight = 116
+        AmendPalletWeight = PalletDespatchWeightAdjustment
         BinDeletion = 2
         BinReceipt = 3
         BinReturn = 117
@@ -263,7 +267,7 @@ Public Class DorleZaConstants
         CreateEmptyBin = 136
         CreateIntercoDespatch = 137
         CreateInventory = 138
-        CreateOrAmendPalletTemperature = 139
+        CreateOrAmendPalletTemperature = PalletTemperatureChange
         CreatePackaging = 140
         CreatePacks = NewPack
         CreatePallet = NewPallet
@@ -490,7 +494,7 @@ Public Class DorleZaConstants
         RemoveFromReworkRun = 345
         RemoveIndicatorFromPallet = 346
         RemovePalletFromTruck = 347
-        RemovePalletTemperatureValue = 348
+        RemovePalletTemperatureValue = PalletDespatchTemperature
         Repack_Pallet = 349
         RepackHandlingUnitStore = 350
         Retip_Pack = 20

@@ -33,6 +33,85 @@ Partial Public Class HostedServiceTests
     End Sub
 
     <Fact>
+    Public Sub PalletWeightIsSpreadOverThePacksLessTheTaresAndAnUnknownPalletRefused()
+        Dim args = _host.App.SysArgs
+        ' An instore pallet of an inwards product whose produce requires inwards weights, on a pallet type of tare 20, with two packs.
+        Dim job As PackJob = NewPackJob()
+        Dim produce As New Produce(args) With {.ProduceCode = $"W{job.ProductId}", .DescriptionField = "Kiwifruit",
+            .PaymentMethodId = PaymentMethod.PaymentMethodIndex.Kg, .RequiresInwardsWeights = True}
+        HostedServiceFixture.Succeeded(produce.SaveRecord())
+        HostedServiceFixture.Succeeded(job.Product.OpenRecord(job.ProductId))
+        job.Product.InwardsProduct = True
+        job.Product.ProduceId = CInt(produce.ID)
+        HostedServiceFixture.Succeeded(job.Product.SaveRecord())
+        Dim type As New PalletType(args) With {.PalletTypeCode = $"T{job.ProductId}", .PalletTypeDescription = "Bin", .TareWeight = 20D}
+        HostedServiceFixture.Succeeded(type.SaveRecord())
+        Dim allowMixed As Boolean, palletId As Integer
+        Dim number As String = _host.Service.CreateNewPallet(allowMixed, palletId, "scale1", CInt(type.ID), _host.FacilityId)
+        Dim errMsg As String = ""
+        For i As Integer = 1 To 2
+            HostedServiceFixture.Succeeded(New Pack(args) With {.PalletId = palletId}.CreatePacks(job, errMsg, Nothing, PackStatus.PackStatusIndex.Instore))
+        Next
+        Dim pallet As New Pallet(args)
+        HostedServiceFixture.Succeeded(pallet.OpenRecord(palletId))
+        pallet.PalletStatusId = PalletStatus.PalletStatusIndex.Instore
+        pallet.ProductId = job.ProductId
+        pallet.PalletTypeId = CInt(type.ID)
+        HostedServiceFixture.Succeeded(pallet.SaveRecord())
+
+        Assert.Equal("", _host.Service.UpdatePalletWeight(number, 100D, Nothing))
+        Dim packs = New Pack(args).ListAsPacks(New Pack.FilterArguments With {.PalletId = palletId})
+        Assert.Equal({40D, 40D}, packs.Select(Function(p) p.Weight))
+        Assert.StartsWith("Error opening pallet NOPAL1:", _host.Service.UpdatePalletWeight("NOPAL1", 100D, Nothing))
+    End Sub
+
+    <Fact>
+    Public Sub PalletTemperaturesAreListedWrittenAndRemovedAndAnUnknownPalletRefused()
+        Dim args = _host.App.SysArgs
+        ' A pallet of a product on a pallet type whose temperature set holds one type, "Pulp".
+        Dim tempSet As New TemperatureSet(args) With {.Code = "TS1", .Description = "Coolstore"}
+        HostedServiceFixture.Succeeded(tempSet.SaveRecord())
+        Dim pulp As New TemperatureType(args) With {.Code = "PULP", .Description = "Pulp", .Initial = "P", .SortOrder = 1}
+        HostedServiceFixture.Succeeded(pulp.SaveRecord())
+        HostedServiceFixture.Succeeded(New TemperatureSetToTemperatureType(args) With {.TemperatureSetId = CInt(tempSet.ID), .TemperatureTypeId = CInt(pulp.ID)}.SaveRecord())
+        Dim type As New PalletType(args) With {.PalletTypeCode = "TMP", .PalletTypeDescription = "Chilled", .TemperatureSetId = CInt(tempSet.ID)}
+        HostedServiceFixture.Succeeded(type.SaveRecord())
+        Dim allowMixed As Boolean, palletId As Integer
+        Dim number As String = _host.Service.CreateNewPallet(allowMixed, palletId, "station1", CInt(type.ID), _host.FacilityId)
+        Dim pallet As New Pallet(args)
+        HostedServiceFixture.Succeeded(pallet.OpenRecord(palletId))
+        pallet.ProductId = NewPackJob().ProductId
+        HostedServiceFixture.Succeeded(pallet.SaveRecord())
+
+        Registry.AppReg(args).EnableTemperatures = True
+        Try
+            Assert.True(_host.Service.EnableTemperatures())
+            ' The set's type to enter, a value written, then amended, then removed.
+            Dim temps As DataTable = _host.Service.GetPalletTemperatureDt(number)
+            Assert.Equal({"Pulp"}, temps.AsEnumerable().Select(Function(r) CStr(r("Description"))))
+            Assert.True(IsDBNull(temps.Rows(0)("PalletTemperatureId")))
+            temps.Rows(0)("TemperatureValues") = 1.5D
+            Assert.Equal("", _host.Service.CreatePalletTemperatures(number, temps))
+            temps = _host.Service.GetPalletTemperatureDt(number)
+            Assert.Equal(1.5D, CDec(temps.Rows(0)("TemperatureValues")))
+            temps.Rows(0)("TemperatureValues") = 0.5D
+            Assert.Equal("", _host.Service.CreatePalletTemperatures(number, temps))
+            Dim stored = New PalletTemperature(args).ListAsPalletTemperaturesByPalletId(palletId, Torvovia.Interfaces.Constants.EmptyDateValue)
+            Assert.Equal({0.5D}, stored.Select(Function(t) t.TemperatureValues))
+            temps.Rows(0)("TemperatureValues") = DBNull.Value
+            Assert.Equal("", _host.Service.CreatePalletTemperatures(number, temps))
+            Assert.Empty(New PalletTemperature(args).ListAsPalletTemperaturesByPalletId(palletId, Torvovia.Interfaces.Constants.EmptyDateValue))
+
+            Assert.ThrowsAny(Of ServiceModel.FaultException)(Sub() _host.Service.GetPalletTemperatureDt("NOPAL1"))
+            temps.Rows(0)("PalletTemperatureId") = DBNull.Value
+            temps.Rows(0)("TemperatureValues") = 1D
+            Assert.StartsWith("Error opening pallet NOPAL1:", _host.Service.CreatePalletTemperatures("NOPAL1", temps))
+        Finally
+            Registry.AppReg(args).EnableTemperatures = False
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub BinReceiptingCreatesAReceiptWithTheNextReceiptNumberAndRefusesOneWithoutSupplier()
         Registry.AppReg(_host.App.SysArgs).NextReceiptNumber = "500"
         Dim grower As New Supplier(_host.App.SysArgs) With {.SupplierCode = "G1", .DescriptionField = "Grower One"}
@@ -48,16 +127,70 @@ Partial Public Class HostedServiceTests
         Assert.Equal("501", Registry.AppReg(_host.App.SysArgs).NextReceiptNumber.ToString())
         Assert.Equal("Could not create Inwards Receipt: Supplier must be specified for receipt type 'From Supplier'.",
             _host.Service.CreateNewReceipt(receiptId, -1, Today, receiptNumber, _host.FacilityId, "", "", "", -1, -1, -1, Today, True))
+
+        ' A handheld's offline receipt data is staged, unprocessed, against its receipt; an unknown receipt's against none.
+        Assert.Equal("", _host.Service.UploadReceiptData("<Receipt><Bin>B1</Bin></Receipt>", "500"))
+        Assert.Equal("", _host.Service.UploadReceiptData("<Receipt />", "NORECEIPT"))
+        Dim staged = New OfflineReceiptSyncStaging(_host.App.SysArgs).ListAsOfflineReceiptSyncStagings()
+        Assert.Equal({(receiptId, "<Receipt><Bin>B1</Bin></Receipt>"), (-1, "<Receipt />")},
+            staged.OrderBy(Function(r) CInt(r.ID)).Select(Function(r) (r.InwardsReceiptId, r.SerializedXmlData)))
+        Assert.All(staged, Sub(r) Assert.Equal(OfflineReceiptSyncStatus.OfflineReceiptSyncStatusIndex.SyncUnprocessed, CType(r.OfflineReceiptSyncStatusId, OfflineReceiptSyncStatus.OfflineReceiptSyncStatusIndex)))
     End Sub
 
     <Fact>
-    Public Sub ReworkOpensARunAndRefusesToWasteAnUnknownPack()
+    Public Sub PickerBinsSyncMakesTheSheetsReceiptAndReportsABinWithoutAPrintedBinCard()
+        Registry.AppReg(_host.App.SysArgs).NextReceiptNumber = "700"
+        Dim grower As New Supplier(_host.App.SysArgs) With {.SupplierCode = "G7", .DescriptionField = "Grower Seven"}
+        HostedServiceFixture.Succeeded(grower.SaveRecord())
+        ' A picker sheet not yet synced: its receipt header, then one bin on it.
+        Dim receiptDt As New DataTable("Receipt")
+        For Each c In {"Number", "SupplierId", "FacilityId", "ExternalLoadNumber", "TransportCompanyId", "IntendedRunTypeId"}
+            receiptDt.Columns.Add(c, GetType(String))
+        Next
+        receiptDt.Rows.Add("<Unsynced>", grower.ID.ToString(), _host.FacilityId.ToString(), "SHEET7", "-1", "-1")
+        Dim noPallets As DataTable = Nothing
+        Assert.Equal("", _host.Service.SyncPickerBins(receiptDt, Nothing, Today, noPallets, Nothing))
+        Assert.Equal("700", receiptDt.Rows(0)("Number"))
+        Dim receipt As New InwardsReceipt(_host.App.SysArgs)
+        HostedServiceFixture.Succeeded(receipt.OpenRecordByInwardsReceiptNumber("700"))
+        Assert.Equal(CInt(grower.ID), receipt.SupplierId)
+        Assert.Equal("SHEET7", receipt.ExternalLoadNumber)
+
+        ' The synced sheet's bin 1299999: no bin card was printed for it, so it is reported back and not made.
+        Dim palletDt As New DataTable("Pallets")
+        For Each c In {"PalletNumber", "Packs", "PalletWeight", "PickRateId", "Success", "ErrorMsg", "ProductDescription"}
+            palletDt.Columns.Add(c, GetType(String))
+        Next
+        palletDt.Rows.Add("1299999", "1", "0", "-1")
+        Assert.Equal("", _host.Service.SyncPickerBins(receiptDt, Nothing, Today, palletDt, Nothing))
+        Assert.Equal("False", palletDt.Rows(0)("Success"))
+        Assert.StartsWith("Error opening print job for bin card 1299999:", CStr(palletDt.Rows(0)("ErrorMsg")))
+        Dim bin As New Pallet(_host.App.SysArgs)
+        Assert.NotEqual(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success, bin.OpenRecordByPalletNumber("1299999").Result)
+        ' An unknown sheet's receipt is refused.
+        receiptDt.Rows(0)("Number") = "NORECEIPT"
+        Assert.Equal("Error opening inwards receipt NORECEIPT", _host.Service.SyncPickerBins(receiptDt, Nothing, Today, palletDt, Nothing))
+    End Sub
+
+    <Fact>
+    Public Sub ReworkOpensARunAddsAnInstorePackAndRefusesToWasteAnUnknownPack()
         Dim runId As Integer = _host.Service.CreateReworkRun()
         Dim run As New ReworkRun(_host.App.SysArgs)
         HostedServiceFixture.Succeeded(run.OpenRecord(runId))
         Assert.Equal("1", run.ReworkRunCode)
         Assert.False(run.Completed)
         Assert.ThrowsAny(Of ServiceModel.FaultException)(Sub() _host.Service.WastePack(runId, "NOPACK1"))
+
+        ' An instore pack joins the run, not yet processed; the same pack again, and an unknown one, are refused.
+        Dim errMsg As String = "", pack As Pack = Nothing
+        HostedServiceFixture.Succeeded(New Pack(_host.App.SysArgs).CreatePacks(NewPackJob(), errMsg, pack, PackStatus.PackStatusIndex.Instore))
+        Assert.True(_host.Service.AddPackToReworkRun(pack.LookupField, runId))
+        Dim onRun = New ReworkRunPack(_host.App.SysArgs).ListAsReworkRunPacksByReworkRunId(runId, Torvovia.Interfaces.Constants.EmptyDateValue)
+        Assert.Equal({CInt(pack.ID)}, onRun.Select(Function(p) p.PackId))
+        Assert.Equal(ReworkResult.ReworkResultIndex.Unprocessed, CType(onRun(0).ReworkResultId, ReworkResult.ReworkResultIndex))
+        Assert.ThrowsAny(Of ServiceModel.FaultException)(Sub() _host.Service.AddPackToReworkRun(pack.LookupField, runId))
+        Assert.ThrowsAny(Of ServiceModel.FaultException)(Sub() _host.Service.AddPackToReworkRun("NOPACK1", runId))
+        Assert.Single(New ReworkRunPack(_host.App.SysArgs).ListAsReworkRunPacksByReworkRunId(runId, Torvovia.Interfaces.Constants.EmptyDateValue))
     End Sub
 
     <Fact>
@@ -80,18 +213,63 @@ Partial Public Class HostedServiceTests
         Assert.Equal(2, packs.Count)
         Assert.All(packs, Sub(p) Assert.Equal(job.ProductId, p.ProductId))
         ' The labels go out on a background task after the answer, one StarNet job a pack: the printer's
-        ' number, an online label, the label template; no field values, since nothing fills the labels'
-        ' FormattedLabelData that StarNetPrintingService sends.
+        ' number, an online label, the label template, then the pack's label fields (its grade, count, packrun's
+        ' start as pack date, packrun, net weight among them).
         For wait As Integer = 1 To 60
             If IO.Directory.GetFiles(_host.LabelFolder).Length >= packs.Count Then Exit For
             Threading.Thread.Sleep(500)
         Next
         Dim sent As String() = IO.Directory.GetFiles(_host.LabelFolder).Select(Function(f) IO.File.ReadAllText(f)).ToArray()
         Assert.Equal(packs.Count, sent.Length)
-        Assert.All(sent, Sub(label) Assert.Equal(ChrW(2) & $"1|1|{template.ID}|||" & ChrW(3), label))
+        Dim run As New Packrun(args)
+        HostedServiceFixture.Succeeded(run.OpenRecord(job.PackrunId))
+        For Each label In sent
+            Assert.StartsWith(ChrW(2) & $"1|1|{template.ID}|||", label)
+            Dim fields As String() = label.TrimEnd(ChrW(3)).Split("|"c).Skip(5).ToArray()
+            Assert.Equal({"CHOICE", "/1"}, fields.Take(2))
+            Assert.Contains(run.StartDateTime.ToString("dd/MM/yy"), fields)
+            Assert.Contains("18", fields)
+        Next
 
         Assert.False(_host.Service.RequestPrintJob(999999, CInt(job.ID), 1, errMsg, 1, 0D))
         Assert.NotEmpty(errMsg)
+    End Sub
+
+    <Fact>
+    Public Sub BinPrintJobFillsANewPalletOfThePackJobAndRefusesAPausedJob()
+        Dim args = _host.App.SysArgs
+        ' A pack job whose bins (a pallet type) hold three packs of its product.
+        Dim job As PackJob = NewPackJob()
+        Dim bins As New PalletType(args) With {.PalletTypeCode = $"B{job.ProductId}", .PalletTypeDescription = "Field bin"}
+        HostedServiceFixture.Succeeded(bins.SaveRecord())
+        HostedServiceFixture.Succeeded(New ProductToPalletType(args) With {.ProductId = job.ProductId, .PalletTypeId = CInt(bins.ID), .UnitsPerPallet = 3D}.SaveRecord())
+        job.PalletTypeId = CInt(bins.ID)
+        job.UnitsPerPallet = 3
+        HostedServiceFixture.Succeeded(job.SaveRecord())
+        ' A station area without a printer: the bin's card goes to the user's pallet card printer, of which there is none.
+        Dim area As New PrintingStationArea(args) With {.PrintingStationAreaName = "Bin line"}
+        HostedServiceFixture.Succeeded(area.SaveRecord())
+
+        Dim errMsg As String = ""
+        Assert.True(_host.Service.RequestBinPrintJob(CInt(area.ID), CInt(job.ID), 1, errMsg, 0D), errMsg)
+        ' The job is given a new pallet, which its packs fill on a background task after the answer.
+        HostedServiceFixture.Succeeded(job.OpenRecord(CInt(job.ID)))
+        Assert.True(job.PalletId > 0)
+        Dim packs As List(Of Pack) = Nothing
+        For wait As Integer = 1 To 60
+            packs = New Pack(args).ListAsPacks(New Pack.FilterArguments With {.PalletId = job.PalletId})
+            If packs.Count >= 3 Then Exit For
+            Threading.Thread.Sleep(500)
+        Next
+        Assert.Equal(3, packs.Count)
+        Assert.All(packs, Sub(p) Assert.Equal(CInt(job.ID), p.PackJobId))
+        Assert.Equal(3, _host.Service.LoadPackjobPackCount(CInt(job.ID)))
+        Assert.Equal(0, _host.Service.LoadPackjobPackCount(999999))
+
+        job.Paused = True
+        HostedServiceFixture.Succeeded(job.SaveRecord())
+        Assert.False(_host.Service.RequestBinPrintJob(CInt(area.ID), CInt(job.ID), 1, errMsg, 0D))
+        Assert.Equal("Cannot print label, packjob is currently paused.", errMsg)
     End Sub
 
     <Fact>

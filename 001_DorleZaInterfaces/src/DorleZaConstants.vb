@@ -72,11 +72,15 @@ Public Class DorleZaConstants
 #End Region
 
 #Region "OrderTypeIndex"
+    ''' <summary>
+    ''' Order types, stored as Order.OrderTypeID. Pallet_Sell, with which Pallet.DispatchPallets despatches a sale's
+    ''' pallets, is the sale order (OrderType.OrderTypeIndex.Sale, 1) that Order.CreateNewSaleOrder writes.
+    ''' </summary>
     Public Enum OrderTypeIndex
         Pack_Prod_Transfer = 6
         Pack_Sell = 7
         Pallet_Return = 8
-        Pallet_Sell = 9
+        Pallet_Sell = 1
         SupplierOrder = 10
     End Enum
 #End Region
@@ -218,6 +222,11 @@ Public Class DorleZaConstants
     ''' (Pack.AddPackToReworkRun) is the ReworkPack that Process_ReworkPack checks for, and PalletReworkPallet, which
     ''' Process sends to that handler, is ReworkPack too. PalletsRework (Pallet.ReworkPallet) is the PalletTypeRework that
     ''' Process handles.
+    ''' TT28_DespatchPallet and TT32_UndespatchPallet (Pallet.DespatchScannedPallet, the data service's DespatchPallet and
+    ''' UndespatchPallet) are DespatchPallet and UndespatchPallet, which DispatchPallets tells apart. DespatchPallet, whose
+    ''' handler Process_PalletDespatch despatches a pallet only for PalletDispatch and its packs only for BulkPalletDespatch
+    ''' (or DespatchLine), is PalletDespatch, and so is BulkPalletDespatch; UndespatchPallet is PalletDespatchPallet, which
+    ''' Process sends to the same handler, where any other type undespatches the pallet and its packs.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -246,7 +255,7 @@ Public Class DorleZaConstants
         BinTipReversal = 119
         BulkInsertTransactionRecords = 120
         BulkPackReturnProduct = 121
-        BulkPalletDespatch = 122
+        BulkPalletDespatch = PalletDespatch
         ChangeBinDetails = 123
         ChangeInternalPicker = 124
         ChangePalletOwner = 125
@@ -306,7 +315,7 @@ Public Class DorleZaConstants
         DespatchPackaging = 178
         DespatchPackToCustomer = 179
         DespatchPackToDamaged = 180
-        DespatchPallet = 181
+        DespatchPallet = PalletDespatch
         DESPATCHPALLETCASUAL = 182
         DESPATCHPALLETTRAY = 183
         DespatchReinstate = 184
@@ -536,13 +545,13 @@ Public Class DorleZaConstants
         TruckLoadCreation = 388
         TruckLoadDeletion = 389
         TT17_CreateBin = 17
-        TT28_DespatchPallet = 28
-        TT32_UndespatchPallet = 32
+        TT28_DespatchPallet = DespatchPallet
+        TT32_UndespatchPallet = UndespatchPallet
         TT49_CreateReworkBin = 49
         UnAllocatePallet = 390
         UnallocatePartPallet = 391
         UnallocateStock = 392
-        UndespatchPallet = 393
+        UndespatchPallet = PalletDespatchPallet
         UndespatchPartPallet = 394
         UndespatchRollUpPallet = 395
         UnLoadTruck = 396

@@ -5455,3 +5455,28 @@ FROM dbo.Pallet pa
   LEFT JOIN dbo.SupplierModule sm ON sm.SupplierModuleId = pl.SupplierModuleId
   LEFT JOIN dbo.Supplier s ON s.SupplierId = sm.SupplierId;
 GO
+-- issue 19 / despatch (the data service's GetDespatchDetails, GetDespatchDetailsLoose, DespatchPallet and UndespatchPallet:
+-- Despatch.GetPalletDetails): a despatch's packs with their pallet, product, despatched order line, order and grower
+CREATE VIEW [dbo].[vw_DespatchPackPalletSummary] AS
+SELECT DespatchPack.DespatchId, Pallet.PalletNumber AS Pallet, Pack.PackNumber AS Pack, Product.ProductCode AS Product, OrderLine.LineNumber,
+  PalletProduct.ProductCode AS PalletProduct, DespatchPack.PalletId, Pack.ProductID AS ProductId, DespatchPack.DispatchedOrderLineId AS OrderLineID,
+  OrderLine.PricePerUnit, Pack.BatchId, Pack.PackedOnDate, Pack.BestBeforeDate, Product.ProduceId, Product.FruitPerPack, Pack.Weight,
+  PalletType.PalletTypeDescription, Pack.PackID, OrderLine.OrderUnitTypeID, ISNULL(HandlingUnit.CountUnitsAtPalletLevel, 0) AS CountUnitsAtPalletLevel,
+  [Order].OrderTypeID, EntityAddress.GardeLinCode, PalletType.IsBinPalletType AS IsBin, Despatch.DespatchRef, Pallet.AlternatePalletNumber,
+  Planting.PlantingCode, SupplierModule.SupplierId, SupplierModule.SupplierModuleCode, Supplier.SupplierCode, Supplier.SupplierDescription,
+  SupplierModule.SupplierModuleDescription
+FROM [dbo].[DespatchPack]
+  INNER JOIN [dbo].[Despatch] ON DespatchPack.DespatchId = Despatch.DespatchID
+  INNER JOIN [dbo].[Pack] ON DespatchPack.PackId = Pack.PackID
+  INNER JOIN [dbo].[Pallet] ON DespatchPack.PalletId = Pallet.PalletId
+  LEFT JOIN [dbo].[Product] ON Pack.ProductID = Product.ProductId
+  LEFT JOIN [dbo].[Product] AS PalletProduct ON Pallet.ProductId = PalletProduct.ProductId
+  LEFT JOIN [dbo].[HandlingUnit] ON Product.HandlingUnitId = HandlingUnit.HandlingUnitId
+  LEFT JOIN [dbo].[PalletType] ON Pallet.PalletTypeId = PalletType.PalletTypeID
+  LEFT JOIN [dbo].[OrderLine] ON DespatchPack.DispatchedOrderLineId = OrderLine.OrderLineID
+  LEFT JOIN [dbo].[Order] ON Despatch.OrderID = [Order].OrderID
+  LEFT JOIN [dbo].[EntityAddress] ON Despatch.EntityAddressID = EntityAddress.EntityAddressId
+  LEFT JOIN [dbo].[Planting] ON Pack.PlantingID = Planting.PlantingId
+  LEFT JOIN [dbo].[SupplierModule] ON Planting.SupplierModuleId = SupplierModule.SupplierModuleId
+  LEFT JOIN [dbo].[Supplier] ON SupplierModule.SupplierId = Supplier.SupplierId;
+GO

@@ -571,7 +571,7 @@ INNER JOIN Despatch ON DespatchAllocatePallet.DespatchId = Despatch.DespatchID
                 Dim processQueue As New DorleZa.BusinessObjects.BusinessObjectHelpers.StoredCostsProcessQueue(mSysArgs, MyBase.DbTransaction)
                 Return processQueue.QueuePalletPalletLines(New Integer() {palletId})
             Else
-                Return New MethodResult
+                Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If
         Catch ex As Exception
             Return New MethodResult(ex)

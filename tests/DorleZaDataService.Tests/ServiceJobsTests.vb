@@ -152,6 +152,68 @@ Public Class ServiceJobsTests
         Assert.Contains("already despatched", errMsg)
     End Sub
 
+    <Fact>
+    Public Sub APalletIsDespatchedShownInTheDespatchDetailsAndUndespatched()
+        Dim productId As Integer
+        Dim despatchId As Integer = NewDespatch("D1", productId)
+        Dim palletId As Integer
+        Dim number As String = NewPalletOfPacks(productId, 2, palletId)
+
+        Dim errMsg As String = ""
+        Dim orderLines As New DataTable("OrderLines"), allocatedLines As New DataTable("AllocatedLines")
+        Dim pallets As New DataTable("Pallets"), allocatedPallets As New DataTable("AllocatedPallets")
+        Assert.True(_service.DespatchPallet(despatchId, number, orderLines, allocatedLines, pallets, allocatedPallets, errMsg, True, "tablet") = "True", errMsg)
+        Assert.Equal(CInt(PalletStatus.PalletStatusIndex.Despatched), CInt(_f.Sql("SELECT PalletStatusId FROM dbo.Pallet WHERE PalletId = @p0", palletId)))
+        Assert.Equal(2, CInt(_f.Sql("SELECT COUNT(*) FROM dbo.DespatchPack WHERE DespatchId = @p0 AND PalletId = @p1", despatchId, palletId)))
+        Assert.Equal("2", pallets.Rows.Cast(Of DataRow).Single(Function(r) CInt(r("PalletId")) = palletId)("Packs").ToString())
+
+        orderLines = New DataTable("OrderLines") : pallets = New DataTable("Pallets")
+        Assert.True(_service.GetDespatchDetails(despatchId, orderLines, pallets, allocatedPallets, errMsg) = "True", errMsg)
+        Assert.Equal(number, pallets.Rows.Cast(Of DataRow).Single()("Pallet").ToString())
+        Assert.Equal("False", _service.DespatchPallet(despatchId, number, orderLines, allocatedLines, pallets, allocatedPallets, errMsg, True, "tablet"))
+        Assert.Contains("already despatched", errMsg)
+
+        orderLines = New DataTable("OrderLines") : pallets = New DataTable("Pallets")
+        Assert.True(_service.UndespatchPallet(palletId, despatchId, orderLines, allocatedLines, pallets, allocatedPallets, errMsg, True, "tablet") = "True", errMsg)
+        Assert.NotEqual(CInt(PalletStatus.PalletStatusIndex.Despatched), CInt(_f.Sql("SELECT PalletStatusId FROM dbo.Pallet WHERE PalletId = @p0", palletId)))
+        Assert.Equal(0, CInt(_f.Sql("SELECT COUNT(*) FROM dbo.DespatchPack WHERE DespatchId = @p0", despatchId)))
+        Assert.Equal(0, pallets.Rows.Count)
+    End Sub
+
+    ''' <summary>
+    ''' A customer's sale order (made by the service's CreateNewOrder) with one line of a new product, and its
+    ''' despatch; answers the despatch.
+    ''' </summary>
+    Private Function NewDespatch(code As String, ByRef productId As Integer) As Integer
+        Dim facilityId As Integer = _f.FacilityId()
+        Registry.AppReg(_f.App.SysArgs).DefaultDespatchAddressType = 1
+        Registry.AppReg(_f.App.SysArgs).DefaultTransportCompany = _f.Insert("TransportCompany", "TransportCompanyCode, TransportCompanyDescription", "T" & code, "Own Truck")
+        Registry.AppReg(_f.App.SysArgs).DefaultCurrencyId = _f.Insert("Currency", "CurrencyCode, CurrencyDescription", "C" & code, "Dollar")
+        Dim entityId = _f.Insert("Entity", "EntityCode", code)
+        _f.Insert("EntityAddress", "EntityId, EntityAddressTypeId, CareOf", entityId, 1, "Dock")
+        Dim customerId = _f.Insert("Customer", "CustomerCode, CustomerDescription, EntityID, OrderTypeID", code, "Customer " & code, entityId, 1)
+        Dim produceId = _f.Insert("Produce", "ProduceCode, ProduceDescription", "P" & code, "Produce " & code)
+        productId = _f.Insert("Product", "ProductCode, ProductDescription, ProduceId, FruitPerPack, Weight", "PR" & code, "Product " & code, produceId, 12, 5)
+        _f.Insert("ProductToCustomer", "ProductId, CustomerId", productId, customerId)
+        Dim orderId As Integer
+        Dim orderNumber As String = ""
+        Assert.Equal("", _service.CreateNewOrder(orderId, customerId, Today.AddDays(1), orderNumber, facilityId))
+        _f.Insert("OrderLine", "LineNumber, OrderID, ProductID, Quantity, OrderUnitTypeID, PricePerUnit", 1, orderId, productId, 10,
+                  CInt(OrderUnitType.OrderUnitTypeIndex.Pack), 4.5)
+        Return CInt(_f.Sql("SELECT DespatchID FROM dbo.Despatch WHERE OrderID = @p0", orderId))
+    End Function
+
+    ''' <summary>A new pallet of the product with packs of it; answers its number.</summary>
+    Private Function NewPalletOfPacks(productId As Integer, packs As Integer, ByRef palletId As Integer) As String
+        Dim number As String = _f.NewPallet(palletId)
+        _f.Sql("UPDATE dbo.Pallet SET ProductId = @p0 WHERE PalletId = @p1", productId, palletId)
+        For i As Integer = 1 To packs
+            _f.Insert("Pack", "PackNumber, ProductID, PalletID, PackStatusID, FacilityId, Weight, PackedOnDate, BestBeforeDate", $"{number}{i:00}", productId,
+                      palletId, CInt(PackStatus.PackStatusIndex.Instore), _f.FacilityId(), 5, Today, Today.AddDays(20))
+        Next
+        Return number
+    End Function
+
 #End Region
 
 #Region "Truck loads"

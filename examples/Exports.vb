@@ -43,11 +43,13 @@ Public Module ExportExamples
     ''' <summary>
     ''' payroll-export format folder season: the payroll file of the packs picked in a payroll season
     ''' (PayrollExportFactory.GetPayrollExporter; 1 Montage, 2 Zambion) with PayrollSeasonId and
-    ''' PayrollExportFolder set as the payroll settings set them; the season comes from picker-import.
+    ''' PayrollExportFolder set as the payroll settings set them; the season and its pickers come from
+    ''' picker-import, and each picker gets two field packs (FieldPacks) unless the season has some.
     ''' </summary>
     Public Function PayrollExport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
         Dim season As New PayrollSeason(sysArgs)
         season.OpenRecordByPayrollSeasonCode(args(2)).ThrowIfError()
+        FieldPacks(sysArgs, CInt(season.ID))
         IO.Directory.CreateDirectory(args(1))
         Registry.AppReg(sysArgs).PayrollSeasonId = CInt(season.ID)
         Registry.AppReg(sysArgs).PayrollExportFolder = args(1)
@@ -61,9 +63,43 @@ Public Module ExportExamples
             End With
         End If
         Dim result As IMethodResult = exporter.ExportPayrollFile()
-        Console.WriteLine(If(result.IsSuccessful, "exported: " & String.Join(", ", IO.Directory.GetFiles(args(1))), result.ErrorMessage))
-        Return If(result.IsSuccessful, 0, 1)
+        If Not result.IsSuccessful Then Console.WriteLine(result.ErrorMessage) : Return 1
+        For Each file In IO.Directory.GetFiles(args(1))
+            Console.WriteLine(file & ":")
+            Console.Write(IO.File.ReadAllText(file))
+        Next
+        Return 0
     End Function
+
+    ''' <summary>
+    ''' The field packs (buckets) that a receipt of a grower's bins would record for the pickers of a payroll season:
+    ''' two a picker, numbered by Picker.GenerateFieldPackNumbers, picked today at pick rate A from master.sql's
+    ''' planting ORCH1-ROY, of quality OK; made when no pack of the season's pickers exists.
+    ''' </summary>
+    Private Sub FieldPacks(ByVal sysArgs As ISystemArguments, ByVal seasonId As Integer)
+        ExampleRecords.Master(sysArgs, "examples/data")
+        Dim pickerIds As New List(Of Object)
+        Using cmd = sysArgs.Db.GetSqlStringCommand("SELECT [PickerId] FROM [dbo].[Picker] WHERE [PayrollSeasonId] = @SeasonId AND NOT EXISTS (SELECT * FROM [dbo].[Pack] p INNER JOIN [dbo].[Picker] k ON k.[PickerId] = p.[PickerId] WHERE k.[PayrollSeasonId] = @SeasonId)")
+            sysArgs.Db.AddInParameter(cmd, "SeasonId", DbType.Int32, seasonId)
+            For Each row As DataRow In sysArgs.Db.ExecuteDataSet(cmd).Tables(0).Rows
+                pickerIds.Add(row("PickerId"))
+            Next
+        End Using
+        If pickerIds.Count = 0 Then Return
+        Dim rateId = PackingLine.Insert(sysArgs, "PickRate", "PickRateCode", "A", "PickRateDescription", "Grade A picking", "PayrollCode", "PIECE-A")
+        Dim qualityId = PackingLine.Insert(sysArgs, "FieldPackQuality", "FieldPackQualityCode", "OK", "FieldPackQualityDescription", "Good bucket", "ExportCode", "N")
+        Dim planting As New Planting(sysArgs)
+        planting.OpenRecordByFilterArguments(New Planting.FilterArguments With {.PlantingCode = "ORCH1-ROY"}).ThrowIfError()
+        Dim plantingId = CInt(planting.ID)
+        Dim picker As New Picker(sysArgs)
+        For Each pickerId In pickerIds
+            For Each label In picker.GenerateFieldPackNumbers({pickerId}, 2)
+                PackingLine.Insert(sysArgs, "Pack", "PackNumber", label(0), "PickerId", CInt(pickerId), "PickRateId", rateId, "FieldPackQualityId", qualityId,
+                                   "PlantingID", plantingId, "HarvestDate", Today.ToString("yyyyMMdd"), "PackedOnDate", Today.ToString("yyyyMMdd"), "BestBeforeDate", Today.AddDays(30).ToString("yyyyMMdd"),
+                                   "Weight", 18.5D, "PackStatusID", CInt(PackStatus.PackStatusIndex.Instore))
+            Next
+        Next
+    End Sub
 
     ''' <summary>
     ''' despatch-edi-export folder despatch: the EDI file of a despatch (by reference) in its customer group's

@@ -217,7 +217,8 @@ Public Class DorleZaConstants
     ''' AddToReworkRun
     ''' (Pack.AddPackToReworkRun) is the ReworkPack that Process_ReworkPack checks for, and PalletReworkPallet, which
     ''' Process sends to that handler, is ReworkPack too. PalletsRework (Pallet.ReworkPallet) is the PalletTypeRework that
-    ''' Process handles.
+    ''' Process handles. PayrollExportPack (Pack.ExportPacksToPayroll, the payroll exports' packs marked exported) is the
+    ''' PayrollId_export that Process_PayrollExport handles.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -457,7 +458,7 @@ Public Class DorleZaConstants
         PalletWriteOff = 43
         PartialPalletReturn = 314
         PartialReturn = 315
-        PayrollExportPack = 316
+        PayrollExportPack = PayrollId_export
         PayrollId_export = 317
         PickRate = 318
         PoolHandlingUnitStoreReworked = 319

@@ -5485,3 +5485,171 @@ BEGIN
   EXEC [dbo].[sp_BulkUpdatePalletLines] @PalletIds
 END
 GO
+-- issue 20 / payroll export (010 PayrollExportFactory, MontageExport): a picker's field packs (buckets), one row a pack with
+-- its picker (payroll code, picker group), pick rate (its payroll code), field pack quality (its export code, the bad
+-- bucket flag), the planting's orchard and variety; ScanTime is when the pack was recorded.
+CREATE VIEW [dbo].[vw_MontagePayrollExport] AS
+SELECT pk.[PackID], pk.[PackNumber] AS [FieldPackNumber], fq.[ExportCode] AS [BadFieldPack], pr.[PayrollCode] AS [PickRate],
+  pk.[PayrollExported], pk.[Weight], pi.[PayrollCode], sm.[SupplierModuleCode], pk.[HarvestDate], pk.[CreatedDateTime] AS [ScanTime],
+  pk.[PackStatusID], pi.[PickerGroupId], pg.[PickerGroupCode], v.[VarietyCode], v.[VarietyDescription]
+FROM [dbo].[Pack] pk
+  INNER JOIN [dbo].[Picker] pi ON pi.[PickerId] = pk.[PickerId]
+  LEFT JOIN [dbo].[PickerGroup] pg ON pg.[PickerGroupId] = pi.[PickerGroupId]
+  LEFT JOIN [dbo].[PickRate] pr ON pr.[PickRateId] = pk.[PickRateId]
+  LEFT JOIN [dbo].[FieldPackQuality] fq ON fq.[FieldPackQualityId] = pk.[FieldPackQualityId]
+  LEFT JOIN [dbo].[Planting] pl ON pl.[PlantingId] = pk.[PlantingID]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = pl.[SupplierModuleId]
+  LEFT JOIN [dbo].[Variety] v ON v.[VarietyId] = pl.[VarietyId];
+GO
+-- issue 20 / payroll export (010 PayrollExportFactory, ZambionExport): a picker's field packs, one row a pack: the staff
+-- number is the picker's payroll code, the payment name the pick rate's payroll code, the grower the planting's supplier.
+-- No table holds an account code, pay slip text or a pay rate for a pick rate: NULL (a NULL Rate fails the export's Amount).
+CREATE VIEW [dbo].[vw_ZambionPayrollExport] AS
+SELECT pi.[PayrollCode] AS [Staff Number], pr.[PayrollCode] AS [Payment Name], CAST(NULL AS NVARCHAR(50)) AS [Account code],
+  CAST(NULL AS NVARCHAR(100)) AS [Pay slip additional text], pk.[PackID], CAST(NULL AS DECIMAL(18,4)) AS [Rate],
+  pk.[CreatedDateTime], pk.[PackStatusID], pk.[PackNumber] AS [FieldPackNumber], pi.[PickerGroupId], pg.[PickerGroupCode],
+  s.[SupplierCode] AS [Supplier Code], s.[SupplierDescription] AS [Supplier Description]
+FROM [dbo].[Pack] pk
+  INNER JOIN [dbo].[Picker] pi ON pi.[PickerId] = pk.[PickerId]
+  LEFT JOIN [dbo].[PickerGroup] pg ON pg.[PickerGroupId] = pi.[PickerGroupId]
+  LEFT JOIN [dbo].[PickRate] pr ON pr.[PickRateId] = pk.[PickRateId]
+  LEFT JOIN [dbo].[Planting] pl ON pl.[PlantingId] = pk.[PlantingID]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = pl.[SupplierModuleId]
+  LEFT JOIN [dbo].[Supplier] s ON s.[SupplierId] = sm.[SupplierId];
+GO
+-- issue 20 / despatch EDI export (010 DespatchEdiExportFactory, SmartFreshEdiExport): a despatch's packs, one row a pallet,
+-- product and packrun with the count of its packs; ship to is the order's customer, the grower the planting's supplier.
+-- No table holds a lid type, packing treatment or country clearance: NULL.
+CREATE VIEW [dbo].[vw_SfEdiExport] AS
+SELECT d.[DespatchID], c.[CustomerCode] AS [Ship to], d.[DespatchRef] AS [Despatch Ref], d.[EstimatedArrivalDate] AS [Arrival Date],
+  prn.[PackrunCode] AS [Pack run], MIN(pk.[HarvestDate]) AS [Harvest Date], MIN(pk.[PackedOnDate]) AS [Pack Date],
+  s.[SupplierCode] AS [Grower Code], pa.[PalletNumber] AS [Pallet #], pt.[PackTypeCode] AS [Pack Type], ps.[ProductSizeCode] AS [Size],
+  cpd.[CustomerProductNumber] AS [Product Number], COUNT(pk.[PackID]) AS [Qty], CAST(NULL AS NVARCHAR(50)) AS [Lid Type],
+  CAST(NULL AS NVARCHAR(50)) AS [Packing Treatment], CAST(NULL AS NVARCHAR(50)) AS [Country Clearance], v.[VarietyCode] AS [Variety Code],
+  d.[DespatchDate] AS [Ship Date]
+FROM [dbo].[DespatchPack] dp
+  INNER JOIN [dbo].[Despatch] d ON d.[DespatchID] = dp.[DespatchId]
+  INNER JOIN [dbo].[Pack] pk ON pk.[PackID] = dp.[PackId]
+  INNER JOIN [dbo].[Pallet] pa ON pa.[PalletId] = dp.[PalletId]
+  INNER JOIN [dbo].[Product] p ON p.[ProductId] = pk.[ProductID]
+  LEFT JOIN [dbo].[PackType] pt ON pt.[PackTypeId] = p.[PackTypeId]
+  LEFT JOIN [dbo].[ProductSize] ps ON ps.[ProductSizeId] = p.[ProductSizeId]
+  LEFT JOIN [dbo].[Variety] v ON v.[VarietyId] = p.[VarietyId]
+  LEFT JOIN [dbo].[PackJob] j ON j.[PackJobID] = pk.[PackJobID]
+  LEFT JOIN [dbo].[Packrun] prn ON prn.[PackrunId] = j.[PackrunID]
+  LEFT JOIN [dbo].[Planting] pl ON pl.[PlantingId] = pk.[PlantingID]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = pl.[SupplierModuleId]
+  LEFT JOIN [dbo].[Supplier] s ON s.[SupplierId] = sm.[SupplierId]
+  LEFT JOIN [dbo].[Order] o ON o.[OrderID] = d.[OrderID]
+  LEFT JOIN [dbo].[Customer] c ON c.[CustomerID] = o.[CustomerID]
+  LEFT JOIN [dbo].[CustomerGroupProductDefinition] cpd ON cpd.[CustomerGroupId] = c.[CustomerGroupID] AND cpd.[ProductId] = p.[ProductId]
+GROUP BY d.[DespatchID], c.[CustomerCode], d.[DespatchRef], d.[EstimatedArrivalDate], prn.[PackrunCode], s.[SupplierCode],
+  pa.[PalletNumber], pt.[PackTypeCode], ps.[ProductSizeCode], cpd.[CustomerProductNumber], v.[VarietyCode], d.[DespatchDate];
+GO
+-- issue 20 / accounting export (010 IAccountingExport, XeroExport): the lines of payment invoices (buyer-created tax
+-- invoices, TypeId 5) by the invoice's Id: its invoice lines as sales (IsSale 1, the rate the unit price) and its cost lines
+-- as costs (IsSale 0, with their cost type's accounting description, code, tax type and charge method); the contact is the
+-- grower's entity. Invoice lines carry no accounting fields (the export takes the sales account from the settings): NULL.
+CREATE VIEW [dbo].[vw_InvoiceLinesExportBcti] AS
+SELECT pi.[PaymentInvoiceId] AS [Id], pi.[InvoiceNumber], pi.[InvoiceDate], p.[ProductCode], p.[ProductDescription], pil.[Quantity],
+  pil.[Rate] AS [UnitPrice], e.[GSTApplicable] AS [GstApplicable], pil.[Total] AS [Amount], s.[SupplierCode] AS [Code],
+  CAST(0 AS BIT) AS [Selected], 5 AS [TypeId], 'Buyer Created Tax Invoice' AS [Type], CAST(NULL AS NVARCHAR(50)) AS [Reference],
+  s.[DebtorId], dt.[DebtorCode] AS [Debtor], s.[SupplierId], s.[SupplierDescription] AS [Supplier], -1 AS [CustomerId],
+  'N/A' AS [Customer], pi.[Exported], CAST(NULL AS DECIMAL(18,4)) AS [GstAmount], p.[GSTApplicable] AS [GstApplicableProduct],
+  CAST(NULL AS NVARCHAR(50)) AS [AccountingDescription], CAST(NULL AS NVARCHAR(20)) AS [AccountingCode],
+  CAST(NULL AS NVARCHAR(50)) AS [AccountingTaxType], CAST(1 AS BIT) AS [IsSale], e.[EntityName], -1 AS [ChargeMethodId]
+FROM [dbo].[PaymentInvoiceLine] pil
+  INNER JOIN [dbo].[PaymentInvoice] pi ON pi.[PaymentInvoiceId] = pil.[PaymentInvoiceId]
+  INNER JOIN [dbo].[Supplier] s ON s.[SupplierId] = pi.[SupplierId]
+  LEFT JOIN [dbo].[Entity] e ON e.[EntityId] = s.[EntityId]
+  LEFT JOIN [dbo].[Debtor] dt ON dt.[DebtorId] = s.[DebtorId]
+  LEFT JOIN [dbo].[Product] p ON p.[ProductId] = pil.[ProductId]
+WHERE pil.[DeletedDate] = '20991231'
+UNION ALL
+SELECT pi.[PaymentInvoiceId], pi.[InvoiceNumber], pi.[InvoiceDate], p.[ProductCode], p.[ProductDescription], pcl.[Quantity],
+  pcl.[Rate], pcl.[GstApplicable], pcl.[Total], s.[SupplierCode], CAST(0 AS BIT), 5, 'Buyer Created Tax Invoice', NULL,
+  s.[DebtorId], dt.[DebtorCode], s.[SupplierId], s.[SupplierDescription], -1, 'N/A', pi.[Exported], NULL, p.[GSTApplicable],
+  ct.[AccountingDescription], ct.[AccountingCode], ct.[AccountingTaxType], CAST(0 AS BIT), e.[EntityName], ct.[ChargeMethodId]
+FROM [dbo].[PaymentInvoiceCostLine] pcl
+  INNER JOIN [dbo].[PaymentInvoice] pi ON pi.[PaymentInvoiceId] = pcl.[PaymentInvoiceId]
+  INNER JOIN [dbo].[Supplier] s ON s.[SupplierId] = pi.[SupplierId]
+  LEFT JOIN [dbo].[Entity] e ON e.[EntityId] = s.[EntityId]
+  LEFT JOIN [dbo].[Debtor] dt ON dt.[DebtorId] = s.[DebtorId]
+  LEFT JOIN [dbo].[Product] p ON p.[ProductId] = pcl.[ProductId]
+  LEFT JOIN [dbo].[CostType] ct ON ct.[CostTypeId] = pcl.[CostTypeId]
+WHERE pcl.[DeletedDate] = '20991231';
+GO
+-- issue 20 / packout report (016 CombinedPackoutReportFactory, RunPackoutReportBRADANORCombined): what a packrun packed, one
+-- row a packrun and product with its packs' count, weight and TCEs and the run's totals; grade, size, handling unit,
+-- product group, variety and produce of the product; batch, planting, orchard, grower and season of the packrun.
+-- Packout is the row's share of the run's packed weight (%). No table holds a grower's mailing address lines: NULL.
+CREATE VIEW [dbo].[vw_RunPackoutSummaryReport] AS
+SELECT prn.[PackrunId], prn.[StartDateTime], prn.[EndDateTime], t.[TotalPackedQuantity], t.[TotalPackedWeight], t.[TotalTCEs],
+  prn.[PackrunCode], prt.[PackrunTypeDescription], f.[FacilityCode], f.[FacilityDescription], g.[GradeId], g.[GradeCode],
+  g.[GradeDescription], h.[HandlingUnitCode], h.[HandlingUnitDescription], ps.[ProductSizeCode], ps.[ProductSizeDescription],
+  SUM(pk.[Weight]) AS [PackedWeight], COUNT(pk.[PackID]) AS [PackedQuantity],
+  CASE WHEN t.[TotalPackedWeight] = 0 THEN 0 ELSE SUM(pk.[Weight]) * 100 / t.[TotalPackedWeight] END AS [Packout],
+  pl.[PlantingCode], b.[BatchCode], sm.[SupplierModuleCode], s.[SupplierCode], s.[SupplierDescription], p.[FruitPerPack],
+  g.[Marketable], g.[IsRegrade], ps.[MMCount], ps.[MMCountMax], ps.[MMCountMin], g.[IncludeInSizeProfile], v.[VarietyDescription],
+  pd.[ProduceDescription], prn.[PackrunTypeID], pct.[PackrunChargeTypeDescription], prn.[PackrunChargeTypeId],
+  CAST(NULL AS NVARCHAR(100)) AS [MailingAddress1], CAST(NULL AS NVARCHAR(100)) AS [MailingAddress2], g.[IsWaste], e.[EntityName],
+  g.[Tag], pg.[ProductGroupCode], pg.[ProductGroupDescription], prn.[Inweight], prn.[TippedQuantity],
+  COUNT(pk.[PackID]) * p.[TCE] AS [TCEs], p.[TCE] AS [ProductTCEs], p.[ProductCode], p.[ProductDescription], prn.[HarvestDate],
+  prn.[Comments], prn.[PlantingId], h.[FillByWeight], pl.[SeasonId], g.[ReportingCode], p.[HandlingUnitId], s.[SupplierId],
+  prn.[PackoutReportComments], ht.[HandlingUnitTypeCode], ht.[HandlingUnitTypeDescription]
+FROM [dbo].[Pack] pk
+  INNER JOIN [dbo].[PackJob] j ON j.[PackJobID] = pk.[PackJobID]
+  INNER JOIN [dbo].[Packrun] prn ON prn.[PackrunId] = j.[PackrunID]
+  INNER JOIN [dbo].[Product] p ON p.[ProductId] = pk.[ProductID]
+  INNER JOIN (SELECT j2.[PackrunID], COUNT(pk2.[PackID]) AS [TotalPackedQuantity], SUM(pk2.[Weight]) AS [TotalPackedWeight],
+      SUM(p2.[TCE]) AS [TotalTCEs]
+    FROM [dbo].[Pack] pk2 INNER JOIN [dbo].[PackJob] j2 ON j2.[PackJobID] = pk2.[PackJobID]
+      INNER JOIN [dbo].[Product] p2 ON p2.[ProductId] = pk2.[ProductID]
+    WHERE pk2.[PackStatusID] <> 4
+    GROUP BY j2.[PackrunID]) t ON t.[PackrunID] = prn.[PackrunId]
+  LEFT JOIN [dbo].[PackrunType] prt ON prt.[PackrunTypeID] = prn.[PackrunTypeID]
+  LEFT JOIN [dbo].[PackrunChargeType] pct ON pct.[PackrunChargeTypeId] = prn.[PackrunChargeTypeId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = prn.[FacilityId]
+  LEFT JOIN [dbo].[Grade] g ON g.[GradeId] = p.[GradeId]
+  LEFT JOIN [dbo].[ProductSize] ps ON ps.[ProductSizeId] = p.[ProductSizeId]
+  LEFT JOIN [dbo].[HandlingUnit] h ON h.[HandlingUnitId] = p.[HandlingUnitId]
+  LEFT JOIN [dbo].[HandlingUnitType] ht ON ht.[HandlingUnitTypeId] = h.[HandlingUnitTypeId]
+  LEFT JOIN [dbo].[ProductGroup] pg ON pg.[ProductGroupID] = p.[ProductGroupID]
+  LEFT JOIN [dbo].[Variety] v ON v.[VarietyId] = p.[VarietyId]
+  LEFT JOIN [dbo].[Produce] pd ON pd.[ProduceId] = p.[ProduceId]
+  LEFT JOIN [dbo].[Batch] b ON b.[BatchId] = prn.[BatchId]
+  LEFT JOIN [dbo].[Planting] pl ON pl.[PlantingId] = prn.[PlantingId]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = pl.[SupplierModuleId]
+  LEFT JOIN [dbo].[Supplier] s ON s.[SupplierId] = sm.[SupplierId]
+  LEFT JOIN [dbo].[Entity] e ON e.[EntityId] = s.[EntityId]
+WHERE pk.[PackStatusID] <> 4
+GROUP BY prn.[PackrunId], prn.[StartDateTime], prn.[EndDateTime], t.[TotalPackedQuantity], t.[TotalPackedWeight], t.[TotalTCEs],
+  prn.[PackrunCode], prt.[PackrunTypeDescription], f.[FacilityCode], f.[FacilityDescription], g.[GradeId], g.[GradeCode],
+  g.[GradeDescription], h.[HandlingUnitCode], h.[HandlingUnitDescription], ps.[ProductSizeCode], ps.[ProductSizeDescription],
+  pl.[PlantingCode], b.[BatchCode], sm.[SupplierModuleCode], s.[SupplierCode], s.[SupplierDescription], p.[FruitPerPack],
+  g.[Marketable], g.[IsRegrade], ps.[MMCount], ps.[MMCountMax], ps.[MMCountMin], g.[IncludeInSizeProfile], v.[VarietyDescription],
+  pd.[ProduceDescription], prn.[PackrunTypeID], pct.[PackrunChargeTypeDescription], prn.[PackrunChargeTypeId], g.[IsWaste],
+  e.[EntityName], g.[Tag], pg.[ProductGroupCode], pg.[ProductGroupDescription], prn.[Inweight], prn.[TippedQuantity], p.[TCE],
+  p.[ProductCode], p.[ProductDescription], prn.[HarvestDate], prn.[Comments], prn.[PlantingId], h.[FillByWeight], pl.[SeasonId],
+  g.[ReportingCode], p.[HandlingUnitId], s.[SupplierId], prn.[PackoutReportComments], ht.[HandlingUnitTypeCode],
+  ht.[HandlingUnitTypeDescription];
+GO
+-- issue 20 / packout report (016 CombinedPackoutReportFactory, the reports' tipped totals; Packrun.GetTippedProductData): the
+-- pallets (bins) tipped into a packrun, one row a packrun and product with the count of bins, their packs and the packs'
+-- weight. No table tells crates from bins: Crates NULL.
+CREATE VIEW [dbo].[vw_RunPackoutTipped] AS
+SELECT prn.[PackrunId], prn.[StartDateTime], prn.[EndDateTime], f.[FacilityCode], f.[FacilityDescription], prt.[PackrunTypeDescription],
+  pd.[RequiresInwardsWeights], COUNT(DISTINCT pa.[PalletId]) AS [Units],
+  COUNT(DISTINCT pa.[PalletId]) AS [Bins], CAST(NULL AS INT) AS [Crates], COUNT(pk.[PackID]) AS [PackCount],
+  SUM(pk.[Weight]) AS [TippedWeight], p.[ProductCode], p.[ProductDescription], h.[HandlingUnitDescription]
+FROM [dbo].[Pallet] pa
+  INNER JOIN [dbo].[Packrun] prn ON prn.[PackrunId] = pa.[TippedPackrunId]
+  INNER JOIN [dbo].[Pack] pk ON pk.[PalletID] = pa.[PalletId]
+  LEFT JOIN [dbo].[Product] p ON p.[ProductId] = pk.[ProductID]
+  LEFT JOIN [dbo].[HandlingUnit] h ON h.[HandlingUnitId] = p.[HandlingUnitId]
+  LEFT JOIN [dbo].[Produce] pd ON pd.[ProduceId] = p.[ProduceId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = prn.[FacilityId]
+  LEFT JOIN [dbo].[PackrunType] prt ON prt.[PackrunTypeID] = prn.[PackrunTypeID]
+GROUP BY prn.[PackrunId], prn.[StartDateTime], prn.[EndDateTime], f.[FacilityCode], f.[FacilityDescription], prt.[PackrunTypeDescription],
+  pd.[RequiresInwardsWeights], p.[ProductCode], p.[ProductDescription], h.[HandlingUnitDescription];
+GO

@@ -3,8 +3,9 @@
 -- file carry, the product with its produce, variety, grade, size, handling unit and pallet type; the XML file's
 -- carrier; the order file's customer (FRESHCO, its delivery address and its group's product number 123); for
 -- the banking export, SUP1's bank account and its payment invoice GP-1001 in pool POOL1, paid from the account
--- of the pool's online banking code GROW; for the despatch EDI file, FRESHCO's group on the SmartFresh format (3)
--- and its order SO-2001 with despatch D-2001.
+-- of the pool's online banking code GROW, and a packing charge (cost type PACK) on it for the accounting export; for
+-- the despatch EDI file, FRESHCO's group on the SmartFresh format (3) and its order SO-2001 with despatch D-2001 of
+-- pallet 880000201, four packs of APL-80 from ORCH1's Royal Gala planting ORCH1-ROY packed on packrun R2001.
 -- One statement per GO.
 INSERT INTO [dbo].[Entity] ([EntityCode], [EntityName], [EntityTypeId]) VALUES ('SUP1', 'Orchard Supplies Ltd', 1)
 GO
@@ -81,4 +82,34 @@ GO
 INSERT INTO [dbo].[Despatch] ([DespatchRef], [DespatchDate], [OrderID], [EntityAddressId])
 SELECT 'D-2001', '20261204', o.[OrderID], a.[EntityAddressId] FROM [dbo].[Order] o, [dbo].[EntityAddress] a
 WHERE o.[OrderNumber] = 'SO-2001' AND a.[Suburb] = 'Te Puke'
+GO
+INSERT INTO [dbo].[CostType] ([CostTypeCode], [CostTypeDescription], [AccountingDescription], [AccountingCode], [AccountingTaxType])
+VALUES ('PACK', 'Packing charge', 'Packing charges', '310', 'GST on Expenses')
+GO
+INSERT INTO [dbo].[PaymentInvoiceCostLine] ([PaymentInvoiceId], [CostTypeId], [ProductId], [Quantity], [Rate], [Total])
+SELECT i.[PaymentInvoiceId], c.[CostTypeId], p.[ProductId], 100, 1.5, 150 FROM [dbo].[PaymentInvoice] i, [dbo].[CostType] c, [dbo].[Product] p
+WHERE i.[InvoiceNumber] = 'GP-1001' AND c.[CostTypeCode] = 'PACK' AND p.[ProductCode] = 'APL-80'
+GO
+INSERT INTO [dbo].[Planting] ([SupplierModuleId], [ProduceId], [VarietyId], [PlantingCode])
+SELECT m.[SupplierModuleId], v.[ProduceId], v.[VarietyId], 'ORCH1-ROY' FROM [dbo].[SupplierModule] m, [dbo].[Variety] v
+WHERE m.[SupplierModuleCode] = 'ORCH1' AND v.[VarietyCode] = 'ROY'
+GO
+INSERT INTO [dbo].[Packrun] ([PackrunCode], [PlantingId], [PackrunTypeID], [StartDateTime], [EndDateTime])
+SELECT 'R2001', [PlantingId], 9, '2026-12-03T07:00:00', '2026-12-03T15:00:00' FROM [dbo].[Planting] WHERE [PlantingCode] = 'ORCH1-ROY'
+GO
+INSERT INTO [dbo].[PackJob] ([PackrunID], [ProductID], [PackedOnDate])
+SELECT r.[PackrunId], p.[ProductId], '20261203' FROM [dbo].[Packrun] r, [dbo].[Product] p WHERE r.[PackrunCode] = 'R2001' AND p.[ProductCode] = 'APL-80'
+GO
+INSERT INTO [dbo].[Pallet] ([PalletNumber], [PalletStatusId], [PalletTypeId], [ProductId])
+SELECT '880000201', 3, t.[PalletTypeID], p.[ProductId] FROM [dbo].[PalletType] t, [dbo].[Product] p WHERE t.[PalletTypeCode] = 'B' AND p.[ProductCode] = 'APL-80'
+GO
+INSERT INTO [dbo].[Pack] ([PackNumber], [PackStatusID], [ProductID], [PackJobID], [PlantingID], [PalletID], [Weight], [PackedOnDate], [HarvestDate])
+SELECT n.[N], 3, j.[ProductID], j.[PackJobID], r.[PlantingId], pa.[PalletId], 18.5, '20261203', '20261202'
+FROM [dbo].[PackJob] j INNER JOIN [dbo].[Packrun] r ON r.[PackrunId] = j.[PackrunID], [dbo].[Pallet] pa,
+  (SELECT '88000020101' AS [N] UNION ALL SELECT '88000020102' UNION ALL SELECT '88000020103' UNION ALL SELECT '88000020104') n
+WHERE r.[PackrunCode] = 'R2001' AND pa.[PalletNumber] = '880000201'
+GO
+INSERT INTO [dbo].[DespatchPack] ([DespatchId], [PackId], [PalletId], [ProductId])
+SELECT d.[DespatchID], p.[PackID], p.[PalletID], p.[ProductID] FROM [dbo].[Despatch] d, [dbo].[Pack] p
+INNER JOIN [dbo].[Pallet] pa ON pa.[PalletId] = p.[PalletID] WHERE d.[DespatchRef] = 'D-2001' AND pa.[PalletNumber] = '880000201'
 GO

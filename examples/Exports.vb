@@ -126,12 +126,18 @@ Public Module ExportExamples
 
     ''' <summary>
     ''' accounting-export folder invoice...: payment invoices (by number, as buyer-created tax invoices) in the
-    ''' accounting import layout (IAccountingExport.Export of the Xero export) into InvoiceExportFolder.
+    ''' accounting import layout (IAccountingExport.Export of the Xero export) into InvoiceExportFolder, the sales
+    ''' lines on the sales account of the accounting settings; prints the file.
     ''' </summary>
     Public Function AccountingExport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
         ExampleRecords.Master(sysArgs, "examples/data")
         IO.Directory.CreateDirectory(args(0))
-        Registry.AppReg(sysArgs).InvoiceExportFolder = args(0)
+        With Registry.AppReg(sysArgs)
+            .InvoiceExportFolder = args(0)
+            .SalesAccountingDescription = "Fruit purchases"
+            .SalesAccountingCode = "300"
+            .SalesAccountTaxType = "GST on Expenses"
+        End With
         Dim invoices As New DataTable()
         invoices.Columns.Add("Id", GetType(Integer))
         invoices.Columns.Add("TypeId", GetType(Integer))
@@ -143,8 +149,12 @@ Public Module ExportExamples
 
         Dim exporter As IAccountingExport = New XeroExport(sysArgs)
         Dim result As IMethodResult = exporter.Export(invoices)
-        Console.WriteLine(If(result.IsSuccessful, "exported: " & String.Join(", ", IO.Directory.GetFiles(args(0))), result.ErrorMessage))
-        Return If(result.IsSuccessful, 0, 1)
+        If Not result.IsSuccessful Then Console.WriteLine(result.ErrorMessage) : Return 1
+        For Each file In IO.Directory.GetFiles(args(0))
+            Console.WriteLine(file & ":")
+            Console.Write(IO.File.ReadAllText(file))
+        Next
+        Return 0
     End Function
 
 End Module

@@ -54,22 +54,71 @@ Public Module Documents
     End Function
 
     ''' <summary>
-    ''' packout-report &lt;packrun id&gt; &lt;file&gt;: the combined packout report of the settings' PackoutReportFormatId,
-    ''' loaded for the packrun in its final mode, written to the file as text.
+    ''' packout-report &lt;file&gt;: makes a packout packrun of a grower's planting (packs of two export sizes and of
+    ''' a reject grade packed on it, two bins of the grower's fruit tipped into it) and writes the combined packout
+    ''' report of the settings' PackoutReportFormatId (CombinedPackoutReportFactory), loaded for the packrun in its
+    ''' final mode, to the file as text; prints the report's rows.
     ''' </summary>
     Public Function PackoutReport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
-        If args.Length <> 2 Then
-            Console.Error.WriteLine("usage: packout-report <packrun id> <file>")
+        If args.Length <> 1 Then
+            Console.Error.WriteLine("usage: packout-report <file>")
             Return 2
         End If
+        Dim packrunId As Integer = PackoutPackrun(sysArgs)
         Dim report = CombinedPackoutReportFactory.LoadCombinePackoutReport(sysArgs, "Packout", True, False, "")
         Dim packruns As New DataTable()
         packruns.Columns.Add("PackrunID", GetType(Integer))
-        packruns.Rows.Add(CInt(args(0)))
+        packruns.Rows.Add(packrunId)
         DirectCast(report, XtraReport).DataSource = packruns
         report.LoadReport(CombinedPackoutReportFactory.ReportMode.Final)
-        Export(DirectCast(report, XtraReport), args(1))
+        Console.WriteLine("packrun " & packrunId & ": grade, size, packs, kg, tipped kg, bins (the report's rows)")
+        For Each row As DataRow In CType(DirectCast(report, XtraReport).DataSource, DataTable).Rows
+            Console.WriteLine(String.Join(", ", {"GradeDescription", "ProductSizeCode", "PackedQuantity", "PackedWeight", "TippedWeight", "Units"}.Select(Function(c) row(c).ToString())))
+        Next
+        Export(DirectCast(report, XtraReport), args(0))
         Return 0
+    End Function
+
+    ''' <summary>
+    ''' A packout packrun as the packing line leaves it: its grower's planting and facility, 10 packs of Royal Gala 80s
+    ''' and 6 of 100s (export, marketable) and 3 bins of juice fruit (reject) packed on its pack jobs, and two bins of
+    ''' 400 kg tipped into it. Returns its id.
+    ''' </summary>
+    Friend Function PackoutPackrun(ByVal sysArgs As ISystemArguments) As Integer
+        Dim stamp As String = Now.ToString("MMddHHmmss")
+        Dim entityId = PackingLine.Insert(sysArgs, "Entity", "EntityCode", "G" & stamp, "EntityName", "Hillside Orchards Ltd")
+        Dim supplierId = PackingLine.Insert(sysArgs, "Supplier", "EntityId", entityId, "SupplierCode", "G" & stamp, "SupplierDescription", "Hillside Orchards")
+        Dim moduleId = PackingLine.Insert(sysArgs, "SupplierModule", "SupplierId", supplierId, "SupplierModuleCode", "B" & stamp, "SupplierModuleDescription", "Block 1")
+        Dim produceId = PackingLine.Insert(sysArgs, "Produce", "ProduceCode", "A" & stamp.Substring(4), "ProduceDescription", "Apples")
+        Dim varietyId = PackingLine.Insert(sysArgs, "Variety", "ProduceId", produceId, "VarietyCode", "R" & stamp.Substring(4), "VarietyDescription", "Royal Gala")
+        Dim plantingId = PackingLine.Insert(sysArgs, "Planting", "SupplierModuleId", moduleId, "ProduceId", produceId, "VarietyId", varietyId, "PlantingCode", "P" & stamp)
+        Dim facilityId = PackingLine.Insert(sysArgs, "Facility", "FacilityCode", "F" & stamp.Substring(4), "FacilityDescription", "Packhouse One")
+        Dim exportId = PackingLine.Insert(sysArgs, "Grade", "GradeCode", "E" & stamp.Substring(4), "GradeDescription", "Export", "Marketable", 1)
+        Dim juiceId = PackingLine.Insert(sysArgs, "Grade", "GradeCode", "J" & stamp.Substring(4), "GradeDescription", "Juice", "Marketable", 0)
+        Dim unitId = PackingLine.Insert(sysArgs, "HandlingUnit", "HandlingUnitCode", "T" & stamp.Substring(4), "HandlingUnitDescription", "Tray carton")
+        Dim binUnitId = PackingLine.Insert(sysArgs, "HandlingUnit", "HandlingUnitCode", "B" & stamp.Substring(4), "HandlingUnitDescription", "Field bin")
+        Dim packrunId = PackingLine.Insert(sysArgs, "Packrun", "PackrunCode", "R" & stamp, "PackrunTypeID", CInt(DorleZa.Interfaces.Enumerators.PackrunTypeIndex.Packout), "PlantingId", plantingId,
+                                           "FacilityId", facilityId, "StartDateTime", Today.ToString("yyyyMMdd"), "EndDateTime", Today.ToString("yyyyMMdd"), "Inweight", 800D)
+        For Each packed In {({"80", "Count 80", "75", exportId, 10}), ({"100", "Count 100", "65", exportId, 6}), ({"JUICE", "Juice", "0", juiceId, 3})}
+            Dim sizeId = PackingLine.Insert(sysArgs, "ProductSize", "ProduceId", produceId, "ProductSizeCode", CStr(packed(0)), "ProductSizeDescription", CStr(packed(1)), "MMCountMin", CInt(packed(2)))
+            Dim productId = PackingLine.Insert(sysArgs, "Product", "ProductCode", CStr(packed(0)) & stamp, "ProductDescription", "Royal Gala " & CStr(packed(1)), "ProduceId", produceId,
+                                               "VarietyId", varietyId, "GradeId", CInt(packed(3)), "ProductSizeId", sizeId, "HandlingUnitId", unitId, "Weight", 18.5D, "TCE", 1D)
+            Dim jobId = PackingLine.Insert(sysArgs, "PackJob", "PackrunID", packrunId, "ProductID", productId, "PackedOnDate", Today.ToString("yyyyMMdd"))
+            For i As Integer = 1 To CInt(packed(4))
+                PackingLine.Insert(sysArgs, "Pack", "PackNumber", CStr(packed(0)) & stamp & i.ToString("00"), "ProductID", productId, "PackJobID", jobId, "PlantingID", plantingId,
+                                   "PackStatusID", CInt(PackStatus.PackStatusIndex.Instore), "Weight", 18.5D, "PackedOnDate", Today.ToString("yyyyMMdd"))
+            Next
+        Next
+        Dim binProductId = PackingLine.Insert(sysArgs, "Product", "ProductCode", "BIN" & stamp, "ProductDescription", "Royal Gala field bin", "ProduceId", produceId,
+                                              "VarietyId", varietyId, "HandlingUnitId", binUnitId, "InwardsProduct", 1)
+        Dim binTypeId = PackingLine.Insert(sysArgs, "PalletType", "PalletTypeCode", "BIN" & stamp.Substring(6), "PalletTypeDescription", "Field bin", "IsBinPalletType", 1)
+        For i As Integer = 1 To 2
+            Dim binId = PackingLine.Insert(sysArgs, "Pallet", "PalletNumber", "7" & stamp & i, "PalletTypeId", binTypeId, "PalletStatusId", CInt(PalletStatus.PalletStatusIndex.Tipped),
+                                           "TippedPackrunId", packrunId, "ProductId", binProductId)
+            PackingLine.Insert(sysArgs, "Pack", "PackNumber", "7" & stamp & i, "ProductID", binProductId, "PalletID", binId, "PlantingID", plantingId,
+                               "PackStatusID", CInt(PackStatus.PackStatusIndex.Tipped), "Weight", 400D)
+        Next
+        Return packrunId
     End Function
 
     Private Sub Export(ByVal report As XtraReport, ByVal file As String)

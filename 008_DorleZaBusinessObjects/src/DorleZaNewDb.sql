@@ -5635,16 +5635,18 @@ GROUP BY prn.[PackrunId], prn.[StartDateTime], prn.[EndDateTime], t.[TotalPacked
   ht.[HandlingUnitTypeDescription];
 GO
 -- issue 20 / packout report (016 CombinedPackoutReportFactory, the reports' tipped totals; Packrun.GetTippedProductData): the
--- pallets (bins) tipped into a packrun, one row a packrun and product with the count of bins, their packs and the packs'
--- weight. No table tells crates from bins: Crates NULL.
+-- pallets tipped into a packrun, one row a packrun and product with the count of pallets (Units), their packs and the
+-- packs' weight; Bins counts the pallets of a bin pallet type, Crates the packs on pallets of another type.
 CREATE VIEW [dbo].[vw_RunPackoutTipped] AS
 SELECT prn.[PackrunId], prn.[StartDateTime], prn.[EndDateTime], f.[FacilityCode], f.[FacilityDescription], prt.[PackrunTypeDescription],
   pd.[RequiresInwardsWeights], COUNT(DISTINCT pa.[PalletId]) AS [Units],
-  COUNT(DISTINCT pa.[PalletId]) AS [Bins], CAST(NULL AS INT) AS [Crates], COUNT(pk.[PackID]) AS [PackCount],
+  COUNT(DISTINCT CASE WHEN plt.[IsBinPalletType] = 1 THEN pa.[PalletId] END) AS [Bins],
+  SUM(CASE WHEN plt.[IsBinPalletType] = 1 THEN 0 ELSE 1 END) AS [Crates], COUNT(pk.[PackID]) AS [PackCount],
   SUM(pk.[Weight]) AS [TippedWeight], p.[ProductCode], p.[ProductDescription], h.[HandlingUnitDescription]
 FROM [dbo].[Pallet] pa
   INNER JOIN [dbo].[Packrun] prn ON prn.[PackrunId] = pa.[TippedPackrunId]
   INNER JOIN [dbo].[Pack] pk ON pk.[PalletID] = pa.[PalletId]
+  LEFT JOIN [dbo].[PalletType] plt ON plt.[PalletTypeID] = pa.[PalletTypeId]
   LEFT JOIN [dbo].[Product] p ON p.[ProductId] = pk.[ProductID]
   LEFT JOIN [dbo].[HandlingUnit] h ON h.[HandlingUnitId] = p.[HandlingUnitId]
   LEFT JOIN [dbo].[Produce] pd ON pd.[ProduceId] = p.[ProduceId]
@@ -5652,4 +5654,29 @@ FROM [dbo].[Pallet] pa
   LEFT JOIN [dbo].[PackrunType] prt ON prt.[PackrunTypeID] = prn.[PackrunTypeID]
 GROUP BY prn.[PackrunId], prn.[StartDateTime], prn.[EndDateTime], f.[FacilityCode], f.[FacilityDescription], prt.[PackrunTypeDescription],
   pd.[RequiresInwardsWeights], p.[ProductCode], p.[ProductDescription], h.[HandlingUnitDescription];
+GO
+-- issue 20 / packout report (016 CombinedPackoutReportFactory: PackoutBinSummary, the bin summary under the report): the
+-- pallets tipped into a packrun, one row a pallet with its product, its packs' count and weight, bins and crates as in
+-- vw_RunPackoutTipped, and its inwards receipt ('N/A' without one, as the summary reads it).
+CREATE VIEW [dbo].[vw_RunPackoutTippedByPallet] AS
+SELECT prn.[PackrunId], prn.[StartDateTime], prn.[EndDateTime], f.[FacilityCode], f.[FacilityDescription], prt.[PackrunTypeDescription],
+  pd.[RequiresInwardsWeights], 1 AS [Units], CASE WHEN plt.[IsBinPalletType] = 1 THEN 1 ELSE 0 END AS [Bins],
+  CASE WHEN plt.[IsBinPalletType] = 1 THEN 0 ELSE COUNT(pk.[PackID]) END AS [Crates], SUM(pk.[Weight]) AS [TippedWeight],
+  p.[ProductCode], p.[ProductDescription], pa.[PalletNumber], ps.[ProductSizeDescription], h.[HandlingUnitDescription],
+  ISNULL(ir.[InwardsReceiptNumber], 'N/A') AS [InwardsReceiptNumber], ir.[ExternalLoadNumber], COUNT(pk.[PackID]) AS [PackCount],
+  p.[ProduceId]
+FROM [dbo].[Pallet] pa
+  INNER JOIN [dbo].[Packrun] prn ON prn.[PackrunId] = pa.[TippedPackrunId]
+  INNER JOIN [dbo].[Pack] pk ON pk.[PalletID] = pa.[PalletId]
+  LEFT JOIN [dbo].[PalletType] plt ON plt.[PalletTypeID] = pa.[PalletTypeId]
+  LEFT JOIN [dbo].[Product] p ON p.[ProductId] = pa.[ProductId]
+  LEFT JOIN [dbo].[ProductSize] ps ON ps.[ProductSizeId] = p.[ProductSizeId]
+  LEFT JOIN [dbo].[HandlingUnit] h ON h.[HandlingUnitId] = p.[HandlingUnitId]
+  LEFT JOIN [dbo].[Produce] pd ON pd.[ProduceId] = p.[ProduceId]
+  LEFT JOIN [dbo].[InwardsReceipt] ir ON ir.[InwardsReceiptId] = pa.[InwardsReceiptId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = prn.[FacilityId]
+  LEFT JOIN [dbo].[PackrunType] prt ON prt.[PackrunTypeID] = prn.[PackrunTypeID]
+GROUP BY prn.[PackrunId], prn.[StartDateTime], prn.[EndDateTime], f.[FacilityCode], f.[FacilityDescription], prt.[PackrunTypeDescription],
+  pd.[RequiresInwardsWeights], plt.[IsBinPalletType], p.[ProductCode], p.[ProductDescription], pa.[PalletId], pa.[PalletNumber],
+  ps.[ProductSizeDescription], h.[HandlingUnitDescription], ir.[InwardsReceiptNumber], ir.[ExternalLoadNumber], p.[ProduceId];
 GO

@@ -213,8 +213,9 @@ Partial Public Class RunPackoutReportBRADANORCombined
             ' current group.
             Dim singleProductDr = (From dr In reportData
                                    Where dr("ProductSizeCode") = sizeCode AndAlso dr("GradeCode") = gradeCode)
+            ' The grade's rows of every size, this one's too: the percentage of grade is the size's share of them.
             Dim rangeProductDr = (From dr In reportData
-                                  Where dr("ProductSizeCode") <> sizeCode AndAlso dr("GradeCode") = gradeCode)
+                                  Where dr("GradeCode") = gradeCode)
 
             Dim rangeGrade = (From dr In rangeProductDr
                               Select CInt(dr("PackedWeight"))).Sum

@@ -231,6 +231,8 @@ Public Class DorleZaConstants
     ''' handler Process_PalletDespatch despatches a pallet only for PalletDispatch and its packs only for BulkPalletDespatch
     ''' (or DespatchLine), is PalletDespatch, and so is BulkPalletDespatch; UndespatchPallet is PalletDespatchPallet, which
     ''' Process sends to the same handler, where any other type undespatches the pallet and its packs.
+    ''' Process handles. PayrollExportPack (Pack.ExportPacksToPayroll, the payroll exports' packs marked exported) is the
+    ''' PayrollId_export that Process_PayrollExport handles.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -470,7 +472,7 @@ Public Class DorleZaConstants
         PalletWriteOff = 43
         PartialPalletReturn = 314
         PartialReturn = 315
-        PayrollExportPack = 316
+        PayrollExportPack = PayrollId_export
         PayrollId_export = 317
         PickRate = 318
         PoolHandlingUnitStoreReworked = 319

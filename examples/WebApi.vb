@@ -140,17 +140,27 @@ Public Module WebApi
         Return 0
     End Function
 
-    ''' <summary>gardelin-soh-export: SohWebApiExport.ExportSohData, each connection's facilities' stock on hand to its API.</summary>
+    ''' <summary>
+    ''' gardelin-soh-export [pallet number]: SohWebApiExport.ExportSohData, each connection's facilities' stock on hand to
+    ''' its API; with a number, an in-store pallet of it with two packs of SUP1's APL-80 is made first in the first facility
+    ''' of the EXAMPLE connection (when missing).
+    ''' </summary>
     Public Function GardeLinSohExport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        If args.Length > 0 Then ExampleStock(sysArgs, "examples/data", args(0), GardeLinApiConnectionFacility.GetItems(sysArgs, Nothing, CInt(FindConnection(sysArgs).ID)).First().FacilityCode)
         Dim export As New SohWebApiExport(sysArgs)
         AddHandler export.MessageChanged, Sub(m) Console.WriteLine(m)
         AddHandler export.ProgressChanged, Sub(p, m) Console.WriteLine(m)
         Return Report(export.ExportSohData())
     End Function
 
-    ''' <summary>gardelin-dispatch-export &lt;despatch id&gt;: DispatchWebApiExport.ExportDispatchData through the EXAMPLE connection.</summary>
+    ''' <summary>
+    ''' gardelin-dispatch-export &lt;despatch id | facility&gt;: DispatchWebApiExport.ExportDispatchData through the EXAMPLE
+    ''' connection; given a facility code, a sale's despatch of a new pallet of that facility is made first (ExampleDespatch).
+    ''' </summary>
     Public Function GardeLinDispatchExport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
-        Return Report(New DispatchWebApiExport(sysArgs).ExportDispatchData(CInt(args(0)), CInt(FindConnection(sysArgs).ID)))
+        Dim despatchId As Integer
+        If Not Integer.TryParse(args(0), despatchId) Then despatchId = ExampleDespatch(sysArgs, "examples/data", args(0))
+        Return Report(New DispatchWebApiExport(sysArgs).ExportDispatchData(despatchId, CInt(FindConnection(sysArgs).ID)))
     End Function
 
     ''' <summary>gardelin-packsummary-export: PackSummaryWebApiExport.ExportPackSummaries, the packrun summaries to each connection's API.</summary>
@@ -204,16 +214,92 @@ Public Module WebApi
         Return New WebApiCommunicationHelper(sysArgs, CInt(FindConnection(sysArgs).ID))
     End Function
 
-    ''' <summary>The facility of that code, made when missing.</summary>
+    ''' <summary>The facility of that code, made with a packer of its own when missing.</summary>
     Private Function ExampleFacility(ByVal sysArgs As ISystemArguments, ByVal code As String) As Facility
-        Dim facility As New Facility(sysArgs)
-        If facility.OpenRecordByFacilityCode(code).Result <> IMethodResult.MethodResultStatus.Success Then
-            facility.AddNew()
-            facility.FacilityCode = code
-            facility.FacilityDescription = "Site " & code
-            Saved(facility.SaveRecord())
+        Return ExampleRecords.FacilityWithPacker(sysArgs, code)
+    End Function
+
+    ''' <summary>
+    ''' An in-store pallet of that number (bin pallet type B) in the facility with two packs of APL-80 from a planting of
+    ''' SUP1's orchard ORCH1 (master.sql's records in dataFolder; the planting made when missing), as stock on hand; the
+    ''' pallet is returned.
+    ''' </summary>
+    Public Function ExampleStock(ByVal sysArgs As ISystemArguments, ByVal dataFolder As String, ByVal palletNumber As String, ByVal facilityCode As String) As Pallet
+        ExampleRecords.Master(sysArgs, dataFolder)
+        Dim facilityId = CInt(ExampleFacility(sysArgs, facilityCode).ID)
+        Dim pallet As New Pallet(sysArgs)
+        If pallet.OpenRecordByPalletNumber(palletNumber).IsSuccessful Then Return pallet
+        Dim product As New Product(sysArgs)
+        product.OpenRecordByProductCode("APL-80").ThrowIfError()
+        Dim orchard = CInt(sysArgs.Db.ExecuteScalar(sysArgs.Db.GetSqlStringCommand("SELECT SupplierModuleId FROM SupplierModule WHERE SupplierModuleCode = 'ORCH1'")))
+        Dim plantingId = sysArgs.Db.ExecuteScalar(sysArgs.Db.GetSqlStringCommand("SELECT MIN(PlantingId) FROM Planting WHERE SupplierModuleId = " & orchard))
+        If IsDBNull(plantingId) Then
+            Dim planting As New Planting(sysArgs)
+            planting.AddNew()
+            planting.SupplierModuleId = orchard
+            planting.ProduceId = product.ProduceId
+            planting.VarietyId = product.VarietyId
+            planting.PlantedDate = Date.Today.AddYears(-3)
+            planting.SaveRecord().ThrowIfError()
+            plantingId = planting.ID
         End If
-        Return facility
+        pallet = ExampleRecords.PalletInStore(sysArgs, palletNumber, facilityId)
+        pallet.PalletTypeId = CInt(sysArgs.Db.ExecuteScalar(sysArgs.Db.GetSqlStringCommand("SELECT PalletTypeID FROM PalletType WHERE PalletTypeCode = 'B'")))
+        pallet.ProductId = CInt(product.ID)
+        pallet.SaveRecord().ThrowIfError()
+        For i As Integer = 1 To 2
+            Dim pack As New Pack(sysArgs) With {.LookupField = palletNumber.Substring(Math.Max(0, palletNumber.Length - 6)) & "-" & i, .PalletId = CInt(pallet.ID),
+                .FacilityId = facilityId, .ProductId = CInt(product.ID), .PlantingId = CInt(plantingId), .Weight = 18.5D,
+                .HarvestDate = Date.Today.AddDays(-2), .PackedOnDate = Date.Today, .BestBeforeDate = Date.Today.AddDays(60),
+                .DisplayUntilDate = Date.Today.AddDays(55), .PackStatusId = PackStatus.PackStatusIndex.Instore}
+            pack.SaveRecord().ThrowIfError()
+        Next
+        Console.WriteLine($"pallet {palletNumber} ({pallet.ID}) in {facilityCode}: two packs of APL-80 from SUP1's orchard ORCH1")
+        Return pallet
+    End Function
+
+    ''' <summary>
+    ''' A sale (order type 1) to master.sql's FRESHCO, market EU, exporter MKT1, shipped from the facility by FRT1 in a
+    ''' 40 ft reefer, of a new in-store pallet of the facility (ExampleStock) packed on a packrun (type Standard, packing
+    ''' attribute STD): its order, order line, despatch, despatch pallet and packs; the pallet made Despatched. Returns the
+    ''' despatch's id.
+    ''' </summary>
+    Public Function ExampleDespatch(ByVal sysArgs As ISystemArguments, ByVal dataFolder As String, ByVal facilityCode As String) As Integer
+        Dim stamp As String = Now.ToString("MMddHHmmss")
+        Dim pallet = ExampleStock(sysArgs, dataFolder, "88" & stamp.Substring(4), facilityCode)
+        Dim facilityId = CInt(pallet.FacilityId)
+        Dim today = Date.Today.ToString("yyyyMMdd")
+        Dim packrunId = PackingLine.Insert(sysArgs, "Packrun", "PackrunCode", "PR" & stamp, "FacilityId", facilityId, "StartDateTime", today,
+            "PackrunTypeID", CodeId(sysArgs, "PackrunType", "PackrunTypeDescription", "Standard"), "PackingAttributeId", CodeId(sysArgs, "PackingAttribute", "PackingAttributeCode", "STD"))
+        Dim packJobId = PackingLine.Insert(sysArgs, "PackJob", "PackrunID", packrunId, "ProductID", CInt(pallet.ProductId))
+        Dim orderId = PackingLine.Insert(sysArgs, "Order", "CustomerID", CodeId(sysArgs, "Customer", "CustomerCode", "FRESHCO"), "OrderTypeID", 1, "OrderNumber", "SO" & stamp,
+            "PONumber", "PO" & stamp, "FacilityId", facilityId, "MarketId", CodeId(sysArgs, "Market", "MarketCode", "EU"), "MarketerId", CodeId(sysArgs, "Marketer", "MarketerCode", "MKT1"))
+        Dim addressId = CInt(sysArgs.Db.ExecuteScalar(sysArgs.Db.GetSqlStringCommand("SELECT MIN(a.EntityAddressId) FROM EntityAddress a INNER JOIN Customer c ON c.EntityID = a.EntityId WHERE c.CustomerCode = 'FRESHCO'")))
+        Dim despatchId = PackingLine.Insert(sysArgs, "Despatch", "DespatchRef", "GD" & stamp, "DespatchDate", today, "OrderID", orderId, "EntityAddressID", addressId,
+            "SourceFacilityId", facilityId, "LocalTransportCompanyID", CodeId(sysArgs, "TransportCompany", "TransportCompanyCode", "FRT1"),
+            "ContainerTypeId", CodeId(sysArgs, "ContainerType", "ContainerTypeCode", "40RF"), "ContainerNumber", "MSKU" & stamp.Substring(3), "SealNumber", "S" & stamp,
+            "TempRecorder1", "TR" & stamp, "EstDepartureDate", today, "EstimatedArrivalDate", Date.Today.AddDays(30).ToString("yyyyMMdd"))
+        Dim lineId = PackingLine.Insert(sysArgs, "OrderLine", "OrderID", orderId, "ProductID", CInt(pallet.ProductId), "Quantity", 2D, "OrderUnitTypeID", 1, "PricePerUnit", 24D, "DespatchId", despatchId)
+        PackingLine.Insert(sysArgs, "DespatchPallet", "DespatchId", despatchId, "PalletId", CInt(pallet.ID))
+        Using cmd = sysArgs.Db.GetSqlStringCommand("SELECT PackID FROM Pack WHERE PalletID = " & CInt(pallet.ID))
+            For Each packId In sysArgs.Db.ExecuteDataSet(cmd).Tables(0).AsEnumerable().Select(Function(r) CInt(r(0))).ToList()
+                sysArgs.Db.ExecuteNonQuery(sysArgs.Db.GetSqlStringCommand($"UPDATE Pack SET PackJobID = {packJobId}, PackStatusID = {CInt(PackStatus.PackStatusIndex.Despatched)} WHERE PackID = {packId}"))
+                PackingLine.Insert(sysArgs, "DespatchPack", "DespatchId", despatchId, "PackId", packId, "PalletId", CInt(pallet.ID), "DispatchedOrderLineId", lineId, "ProductId", CInt(pallet.ProductId))
+            Next
+        End Using
+        sysArgs.Db.ExecuteNonQuery(sysArgs.Db.GetSqlStringCommand($"UPDATE Pallet SET PalletStatusId = {CInt(PalletStatus.PalletStatusIndex.Despatched)} WHERE PalletId = {CInt(pallet.ID)}"))
+        Console.WriteLine($"despatch GD{stamp} ({despatchId}) of order SO{stamp}: pallet {pallet.PalletNumber}")
+        Return despatchId
+    End Function
+
+    ''' <summary>The id of the [dbo] row with that code (or description), the row made with only it when missing.</summary>
+    Private Function CodeId(ByVal sysArgs As ISystemArguments, ByVal table As String, ByVal codeColumn As String, ByVal code As String) As Integer
+        Using cmd = sysArgs.Db.GetSqlStringCommand($"SELECT MIN({table}Id) FROM [dbo].[{table}] WHERE {codeColumn} = @code")
+            sysArgs.Db.AddInParameter(cmd, "code", DbType.String, code)
+            Dim id = sysArgs.Db.ExecuteScalar(cmd)
+            If Not IsDBNull(id) Then Return CInt(id)
+        End Using
+        Return PackingLine.Insert(sysArgs, table, codeColumn, code)
     End Function
 
     Private Function Saved(ByVal result As IMethodResult) As Boolean

@@ -5455,3 +5455,100 @@ FROM dbo.Pallet pa
   LEFT JOIN dbo.SupplierModule sm ON sm.SupplierModuleId = pl.SupplierModuleId
   LEFT JOIN dbo.Supplier s ON s.SupplierId = sm.SupplierId;
 GO
+-- issue 24, GardeLin stock on hand export (010 SohWebApiExport.ExportSohData reads vw_StockOnHandWebApiData, and 008
+-- PalletIndicator.FetchListBySohPallets joins it): a row per pack (Quantity 1) on an in-store pallet (status 1), with
+-- its product, planting, grower (the planting's supplier), the packer of the pack's facility and the pallet's despatch.
+-- No table holds a pallet's available markets, so AvailableMarkets is NULL.
+CREATE VIEW [dbo].[vw_StockOnHandWebApiData] AS
+SELECT pa.[PalletId] AS [palletid], pa.[PalletNumber], 1 AS [Quantity], pr.[ProductCode], v.[VarietyCode], pl.[PlantingCode],
+  pk.[HarvestDate], sup.[SupplierCode], pt.[PalletTypeCode], pa.[MixedMaterial], pa.[PartPallet], f.[FacilityCode], pa.[FacilityId],
+  pk.[PackedOnDate], NULL AS [AvailableMarkets], pr.[BrandID] AS [BrandId], pr.[GradeId], sup.[MarketerId], pkr.[PackerCode],
+  pkr.[PackerDescription], pkr.[PackerPackingCode], dp.[DespatchId], pa.[PalletStatusId] AS [PalletStatusID],
+  ps.[PalletStatusDescription], sm.[SupplierId], pk.[ProductID] AS [ProductId], pk.[PlantingID] AS [PlantingId],
+  pa.[AlternatePalletNumber]
+FROM [dbo].[Pallet] pa
+  INNER JOIN [dbo].[Pack] pk ON pk.[PalletID] = pa.[PalletId] AND pk.[DeletedDate] = '20991231'
+  LEFT JOIN [dbo].[Product] pr ON pr.[ProductId] = pk.[ProductID]
+  LEFT JOIN [dbo].[Variety] v ON v.[VarietyId] = pr.[VarietyId]
+  LEFT JOIN [dbo].[Planting] pl ON pl.[PlantingId] = pk.[PlantingID]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = pl.[SupplierModuleId]
+  LEFT JOIN [dbo].[Supplier] sup ON sup.[SupplierId] = sm.[SupplierId]
+  LEFT JOIN [dbo].[PalletType] pt ON pt.[PalletTypeID] = pa.[PalletTypeId]
+  LEFT JOIN [dbo].[PalletStatus] ps ON ps.[PalletStatusID] = pa.[PalletStatusId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = pa.[FacilityId]
+  LEFT JOIN [dbo].[Facility] pf ON pf.[FacilityId] = pk.[FacilityId]
+  LEFT JOIN [dbo].[Packer] pkr ON pkr.[PackerId] = pf.[PackerId]
+  LEFT JOIN [dbo].[DespatchPallet] dp ON dp.[PalletId] = pa.[PalletId] AND dp.[DeletedDate] = '20991231'
+WHERE pa.[DeletedDate] = '20991231' AND pa.[PalletStatusId] = 1;
+GO
+-- issue 24, GardeLin stock on hand export (006 OriginalPalletDataHelper.InitCache, for SohWebApiExport's pallet lines):
+-- the packs of a pallet made from another (Pallet.SourcePalletId), counted per source pallet, product, planting,
+-- harvest and pack date.
+CREATE VIEW [dbo].[vw_OriginalPalletData] AS
+SELECT pa.[PalletId], pa.[PalletNumber], src.[PalletNumber] AS [OriginalPallet], pk.[ProductID], pk.[PlantingID], pk.[HarvestDate],
+  pk.[PackedOnDate], COUNT(pk.[PackID]) AS [Quantity]
+FROM [dbo].[Pallet] pa
+  INNER JOIN [dbo].[Pallet] src ON src.[PalletId] = pa.[SourcePalletId]
+  INNER JOIN [dbo].[Pack] pk ON pk.[PalletID] = pa.[PalletId] AND pk.[DeletedDate] = '20991231'
+GROUP BY pa.[PalletId], pa.[PalletNumber], src.[PalletNumber], pk.[ProductID], pk.[PlantingID], pk.[HarvestDate], pk.[PackedOnDate];
+GO
+-- issue 24, GardeLin dispatch export (010 DispatchWebApiExport.ExportDispatchData reads vw_DespatchWebApiData for a
+-- sale): a row per despatched pack (DespatchPack, Quantity 1) with its despatch, order, customer, delivery address,
+-- order line, pallet, packrun, planting and grower (the planting's supplier), the packer of the pack's facility; the
+-- shipment fields are the order's, the container's the despatch's. ProductLineCode is made as 010's
+-- PalletLineDataFetch makes it; OriginalPalletNumber is the number of the pallet it was made from (Pallet.SourcePalletId).
+-- No table holds a pallet's temperature recorder, so TempRecorderSeperated is NULL.
+CREATE VIEW [dbo].[vw_DespatchWebApiData] AS
+SELECT d.[DespatchID], d.[OrderID], d.[DespatchRef], d.[DespatchDate], ot.[OrderTypeDescription], o.[PONumber] AS [CustomerRef],
+  o.[GardeLinRequestId], c.[CustomerCode], mk.[MarketCode], tc.[TransportCompanyCode], da.[GardeLinCode] AS [DeliveryAddressCode],
+  m.[MarketerCode], f.[FacilityCode], d.[ContainerNumber], ct.[ContainerTypeCode], d.[SealNumber], d.[TempRecorder1] AS [TempRecorder],
+  pa.[PalletNumber], pt.[PalletTypeCode], sf.[FacilityCode] AS [SourceFacility], prn.[PackrunCode], prn.[StartDateTime],
+  prt.[PackrunTypeDescription], pl.[PlantingCode], sup.[SupplierCode] AS [GrowerCode], sup.[SupplierCode], v.[VarietyCode],
+  CAST(pk.[BatchId] AS varchar) + '_' + CAST(prn.[PackrunId] AS varchar) + '_' + CAST(pk.[ProductID] AS varchar) + '_'
+    + CONVERT(varchar(8), pk.[HarvestDate], 112) + '_' + CONVERT(varchar(8), pk.[PackedOnDate], 112) AS [ProductLineCode],
+  pr.[ProductCode], pk.[PackedOnDate], pk.[BestBeforeDate], 1 AS [Quantity], pk.[Weight], hu.[CountUnitsAtPalletLevel],
+  pr.[SendToGardeLinAsKg], d.[DeletedDate], sc.[ShippingCompanyName], st.[ShipmentTypeCode], lp.[PortCode] AS [LoadPortCode],
+  dpt.[PortCode] AS [DestinationPortCode], d.[EstDepartureDate], d.[EstimatedArrivalDate], vs.[VesselCode], vs.[VesselDescription],
+  o.[Voyage], o.[GardeLinConnectionId], pkr.[PackerCode], pk.[HarvestDate], o.[CustomOrderNumber], pk.[ProductID] AS [ProductId],
+  pk.[PlantingID] AS [PlantingId], pa.[PalletId], prn.[PackrunId], src.[PalletNumber] AS [OriginalPalletNumber], cu.[CurrencyCode],
+  ol.[PricePerUnit], o.[ExchangeRate], o.[DocumentCutOff], o.[WaybillNumber], o.[CutOff], o.[ContainerReleaseNo],
+  d.[TemperatureSetting], d.[VentSetting], o.[BookingRefNo], o.[ExportPermitNumber], d.[HumiditySetting],
+  NULL AS [TempRecorderSeperated], ol.[RequestLineId] AS [GardeLinRequestLineId], pat.[PackingAttributeCode],
+  prn.[PackrunTypeID], pa.[AlternatePalletNumber]
+FROM [dbo].[DespatchPack] dpk
+  INNER JOIN [dbo].[Despatch] d ON d.[DespatchID] = dpk.[DespatchId]
+  INNER JOIN [dbo].[Pack] pk ON pk.[PackID] = dpk.[PackId]
+  INNER JOIN [dbo].[Pallet] pa ON pa.[PalletId] = dpk.[PalletId]
+  LEFT JOIN [dbo].[Pallet] src ON src.[PalletId] = pa.[SourcePalletId]
+  LEFT JOIN [dbo].[PalletType] pt ON pt.[PalletTypeID] = pa.[PalletTypeId]
+  LEFT JOIN [dbo].[Order] o ON o.[OrderID] = d.[OrderID]
+  LEFT JOIN [dbo].[OrderType] ot ON ot.[OrderTypeID] = o.[OrderTypeID]
+  LEFT JOIN [dbo].[OrderLine] ol ON ol.[OrderLineID] = dpk.[DispatchedOrderLineId]
+  LEFT JOIN [dbo].[Customer] c ON c.[CustomerID] = o.[CustomerID]
+  LEFT JOIN [dbo].[Market] mk ON mk.[MarketId] = o.[MarketId]
+  LEFT JOIN [dbo].[Marketer] m ON m.[MarketerId] = o.[MarketerId]
+  LEFT JOIN [dbo].[Currency] cu ON cu.[CurrencyId] = o.[CurrencyId]
+  LEFT JOIN [dbo].[ShippingCompany] sc ON sc.[ShippingCompanyId] = o.[ShippingCompanyId]
+  LEFT JOIN [dbo].[ShipmentType] st ON st.[ShipmentTypeId] = o.[ShipmentTypeId]
+  LEFT JOIN [dbo].[Port] lp ON lp.[PortId] = o.[LoadPortId]
+  LEFT JOIN [dbo].[Port] dpt ON dpt.[PortId] = o.[PortId]
+  LEFT JOIN [dbo].[Vessel] vs ON vs.[VesselId] = o.[VesselId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = o.[FacilityId]
+  LEFT JOIN [dbo].[Facility] sf ON sf.[FacilityId] = d.[SourceFacilityId]
+  LEFT JOIN [dbo].[TransportCompany] tc ON tc.[TransportCompanyId] = d.[LocalTransportCompanyID]
+  LEFT JOIN [dbo].[EntityAddress] da ON da.[EntityAddressId] = d.[EntityAddressID]
+  LEFT JOIN [dbo].[ContainerType] ct ON ct.[ContainerTypeId] = d.[ContainerTypeId]
+  LEFT JOIN [dbo].[Product] pr ON pr.[ProductId] = pk.[ProductID]
+  LEFT JOIN [dbo].[Variety] v ON v.[VarietyId] = pr.[VarietyId]
+  LEFT JOIN [dbo].[HandlingUnit] hu ON hu.[HandlingUnitId] = pr.[HandlingUnitId]
+  LEFT JOIN [dbo].[PackJob] pj ON pj.[PackJobID] = pk.[PackJobID]
+  LEFT JOIN [dbo].[Packrun] prn ON prn.[PackrunId] = pj.[PackrunID]
+  LEFT JOIN [dbo].[PackrunType] prt ON prt.[PackrunTypeID] = prn.[PackrunTypeID]
+  LEFT JOIN [dbo].[PackingAttribute] pat ON pat.[PackingAttributeId] = prn.[PackingAttributeId]
+  LEFT JOIN [dbo].[Planting] pl ON pl.[PlantingId] = pk.[PlantingID]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = pl.[SupplierModuleId]
+  LEFT JOIN [dbo].[Supplier] sup ON sup.[SupplierId] = sm.[SupplierId]
+  LEFT JOIN [dbo].[Facility] pf ON pf.[FacilityId] = pk.[FacilityId]
+  LEFT JOIN [dbo].[Packer] pkr ON pkr.[PackerId] = pf.[PackerId]
+WHERE dpk.[DeletedDate] = '20991231';
+GO

@@ -153,7 +153,8 @@ Public Class DispatchWebApiExport
 
                     ' Exceptions while building the JSON are not caught in this method, so neither
                     ' event is raised. CStr, CDate and CDec throw on DBNull, so every column they
-                    ' read must hold a value.
+                    ' read must hold a value (a pallet's original pallet number and temperature
+                    ' recorder may be empty: a pallet made from none, no recorder kept for it).
                     methodResult = DispatchHandler.ExportDispatches(CreateDispatchJson(dispatchData), apiHelper)
                 End If
             End If
@@ -246,9 +247,9 @@ Public Class DispatchWebApiExport
                 .AlternatePalletNumber = CStr(firstRow("AlternatePalletNumber")),
                 .PalletType = New PalletTypeJson With {.Code = CStr(firstRow("PalletTypeCode"))},
                 .Site = New SiteJson With {.Code = CStr(firstRow("SourceFacility"))},
-                .OriginalPalletNumber = CStr(firstRow("OriginalPalletNumber")),
+                .OriginalPalletNumber = firstRow.NzStr("OriginalPalletNumber"),
                 .AvailableMarkets = CStr(firstRow("AvailableMarkets")),
-                .TempRecorder = CStr(firstRow("TempRecorderSeperated"))
+                .TempRecorder = firstRow.NzStr("TempRecorderSeperated")
             }
 
 

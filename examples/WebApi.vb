@@ -163,8 +163,13 @@ Public Module WebApi
         Return Report(New DispatchWebApiExport(sysArgs).ExportDispatchData(despatchId, CInt(FindConnection(sysArgs).ID)))
     End Function
 
-    ''' <summary>gardelin-packsummary-export: PackSummaryWebApiExport.ExportPackSummaries, the packrun summaries to each connection's API.</summary>
+    ''' <summary>
+    ''' gardelin-packsummary-export [facility]: PackSummaryWebApiExport.ExportPackSummaries, the packrun summaries not yet
+    ''' exported to each connection's API; given a facility, a packrun's summary and a pallet of it tipped onto a second
+    ''' packrun are made first (ExamplePackrunSummary).
+    ''' </summary>
     Public Function GardeLinPackSummaryExport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        If args.Length > 0 Then ExamplePackrunSummary(sysArgs, "examples/data", args(0))
         Dim export As New PackSummaryWebApiExport(sysArgs)
         AddHandler export.MessageChanged, Sub(m) Console.WriteLine(m)
         AddHandler export.ProgressChanged, Sub(p, m) Console.WriteLine(m)
@@ -290,6 +295,34 @@ Public Module WebApi
         sysArgs.Db.ExecuteNonQuery(sysArgs.Db.GetSqlStringCommand($"UPDATE Pallet SET PalletStatusId = {CInt(PalletStatus.PalletStatusIndex.Despatched)} WHERE PalletId = {CInt(pallet.ID)}"))
         Console.WriteLine($"despatch GD{stamp} ({despatchId}) of order SO{stamp}: pallet {pallet.PalletNumber}")
         Return despatchId
+    End Function
+
+    ''' <summary>
+    ''' A completed packrun (type Standard, packing attribute STD) of the facility that packed a new in-store pallet
+    ''' (ExampleStock) on its pack job, with its summary (two packs, 37 kg), market EU on its QC lot; the pallet tipped onto
+    ''' a second completed packrun; AppRegistry's PackrunTypeIds the Standard type. Returns the first packrun's id.
+    ''' </summary>
+    Public Function ExamplePackrunSummary(ByVal sysArgs As ISystemArguments, ByVal dataFolder As String, ByVal facilityCode As String) As Integer
+        Dim stamp As String = Now.ToString("MMddHHmmss")
+        Dim pallet = ExampleStock(sysArgs, dataFolder, "87" & stamp.Substring(4), facilityCode)
+        Dim plantingId = CInt(sysArgs.Db.ExecuteScalar(sysArgs.Db.GetSqlStringCommand("SELECT MIN(PlantingID) FROM Pack WHERE PalletID = " & CInt(pallet.ID))))
+        Dim typeId = CodeId(sysArgs, "PackrunType", "PackrunTypeDescription", "Standard")
+        Dim packrunIds As New List(Of Integer)
+        For Each code In {"PR" & stamp, "RT" & stamp}
+            packrunIds.Add(PackingLine.Insert(sysArgs, "Packrun", "PackrunCode", code, "FacilityId", CInt(pallet.FacilityId), "PlantingId", plantingId,
+                "StartDateTime", Date.Today.ToString("yyyyMMdd"), "PackrunTypeID", typeId, "PackrunStatusID", CInt(PackrunStatus.PackrunStatusIndex.Completed),
+                "PackingAttributeId", CodeId(sysArgs, "PackingAttribute", "PackingAttributeCode", "STD")))
+        Next
+        Dim packJobId = PackingLine.Insert(sysArgs, "PackJob", "PackrunID", packrunIds(0), "ProductID", CInt(pallet.ProductId), "PackedOnDate", Date.Today.ToString("yyyyMMdd"),
+            "HarvestDate", Date.Today.AddDays(-2).ToString("yyyyMMdd"), "BestBeforeDate", Date.Today.AddDays(60).ToString("yyyyMMdd"))
+        sysArgs.Db.ExecuteNonQuery(sysArgs.Db.GetSqlStringCommand($"UPDATE Pack SET PackJobID = {packJobId} WHERE PalletID = {CInt(pallet.ID)}"))
+        PackingLine.Insert(sysArgs, "PackrunSummary", "PackrunID", packrunIds(0), "ProductID", CInt(pallet.ProductId), "Quantity", 2, "Weight", 37D)
+        Dim lotId = PackingLine.Insert(sysArgs, "PackrunQCLot", "PackrunId", packrunIds(0), "LotNumber", "L" & stamp.Substring(4))
+        PackingLine.Insert(sysArgs, "PackrunQCLotMarket", "PackrunQCLotId", lotId, "MarketId", CodeId(sysArgs, "Market", "MarketCode", "EU"))
+        sysArgs.Db.ExecuteNonQuery(sysArgs.Db.GetSqlStringCommand($"UPDATE Pallet SET TippedPackrunId = {packrunIds(1)}, PalletStatusId = {CInt(PalletStatus.PalletStatusIndex.Tipped)} WHERE PalletId = {CInt(pallet.ID)}"))
+        Registry.AppReg(sysArgs).PackrunTypeIds = New List(Of Object) From {typeId}
+        Console.WriteLine($"packrun PR{stamp} ({packrunIds(0)}): summary of {pallet.PalletNumber}'s two packs; the pallet tipped onto packrun RT{stamp} ({packrunIds(1)})")
+        Return packrunIds(0)
     End Function
 
     ''' <summary>The id of the [dbo] row with that code (or description), the row made with only it when missing.</summary>

@@ -5552,3 +5552,67 @@ FROM [dbo].[DespatchPack] dpk
   LEFT JOIN [dbo].[Packer] pkr ON pkr.[PackerId] = pf.[PackerId]
 WHERE dpk.[DeletedDate] = '20991231';
 GO
+-- issue 24, GardeLin pack summary export (010 PackSummaryWebApiExport through PackSummaryWebApiExportDataFetch reads
+-- vw_GardeLinPackrunSummaryData): a packrun's summary per product (PackrunSummary) with its packrun, type, packing
+-- attribute, planting, grower and the packer of the packrun's facility; pack, harvest and expiry dates are those of the
+-- packrun's pack job of the product (PackJob's PackedOnDate, HarvestDate, BestBeforeDate); the season the planting's.
+-- No table ties a summary to a pallet, so PalletNumber is NULL.
+CREATE VIEW [dbo].[vw_GardeLinPackrunSummaryData] AS
+SELECT ps.[PackrunSummaryId], ps.[PackrunID], prn.[PackrunCode] AS [ProductionRunCode], prn.[StartDateTime] AS [ProductionRunDate],
+  sup.[SupplierCode] AS [GrowerCode], pl.[PlantingCode] AS [ProductionAreaCode], pr.[ProductCode], pj.[PackedOnDate] AS [PackDate],
+  pj.[HarvestDate], pj.[BestBeforeDate] AS [ExpiryDate], ps.[Quantity], ps.[ExportedToGardeLin], ps.[Weight], prn.[PackrunTypeID],
+  prt.[PackrunTypeDescription] AS [ProductionRunTypeDescription], pr.[GradeId], pr.[BrandID], sm.[SupplierId],
+  pkr.[PackerCode] AS [PackhouseCode], sup.[MarketerId], NULL AS [PalletNumber], pl.[SeasonId], pat.[PackingAttributeCode]
+FROM [dbo].[PackrunSummary] ps
+  INNER JOIN [dbo].[Packrun] prn ON prn.[PackrunId] = ps.[PackrunID]
+  LEFT JOIN [dbo].[PackJob] pj ON pj.[PackrunID] = ps.[PackrunID] AND pj.[ProductID] = ps.[ProductID] AND pj.[DeletedDate] = '20991231'
+  LEFT JOIN [dbo].[Product] pr ON pr.[ProductId] = ps.[ProductID]
+  LEFT JOIN [dbo].[PackrunType] prt ON prt.[PackrunTypeID] = prn.[PackrunTypeID]
+  LEFT JOIN [dbo].[PackingAttribute] pat ON pat.[PackingAttributeId] = prn.[PackingAttributeId]
+  LEFT JOIN [dbo].[Planting] pl ON pl.[PlantingId] = prn.[PlantingId]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = pl.[SupplierModuleId]
+  LEFT JOIN [dbo].[Supplier] sup ON sup.[SupplierId] = sm.[SupplierId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = prn.[FacilityId]
+  LEFT JOIN [dbo].[Packer] pkr ON pkr.[PackerId] = f.[PackerId]
+WHERE ps.[DeletedDate] = '20991231';
+GO
+-- issue 24, GardeLin pack summary export (PackSummaryWebApiExportDataFetch.GetMarketExclusions reads
+-- vw_GardeLinPackrunSummaryMarketData): the markets set on a packrun's QC lots (PackrunQCLotMarket). No table holds
+-- an export flag for them, so ExportedToGardeLin is NULL.
+CREATE VIEW [dbo].[vw_GardeLinPackrunSummaryMarketData] AS
+SELECT prn.[PackrunId] AS [PackRunId], prn.[PackrunCode], NULL AS [ExportedToGardeLin], mk.[MarketCode]
+FROM [dbo].[PackrunQCLotMarket] lm
+  INNER JOIN [dbo].[PackrunQCLot] l ON l.[PackrunQCLotId] = lm.[PackrunQCLotId]
+  INNER JOIN [dbo].[Packrun] prn ON prn.[PackrunId] = l.[PackrunId]
+  INNER JOIN [dbo].[Market] mk ON mk.[MarketId] = lm.[MarketId]
+WHERE lm.[DeletedDate] = '20991231';
+GO
+-- issue 24, GardeLin pack summary export (PackSummaryWebApiExportDataFetch.GetTippedSummaryData reads
+-- vw_GardeLinTippedPackrunSummaryData): a row per pack (Quantity 1) on a pallet tipped onto a packrun
+-- (Pallet.TippedPackrunId), with the packrun it was packed on (its pack job's) as the source; each run's code, date,
+-- type, planting and grower; the product's grade and brand, the source grower's supplier and marketer.
+CREATE VIEW [dbo].[vw_GardeLinTippedPackrunSummaryData] AS
+SELECT ton.[PackrunId] AS [TippedOnPackrunId], ton.[PackrunCode] AS [TippedOnProductionRunCode], src.[PackrunId] AS [SourcePackrunId],
+  src.[PackrunCode] AS [SourceProductionRunCode], pr.[ProductCode], 1 AS [Quantity], pk.[Weight],
+  ton.[StartDateTime] AS [TippedOnProductionRunDate], src.[StartDateTime] AS [SourceProductionRunDate],
+  tont.[PackrunTypeDescription] AS [TippedOnProductionRunType], srct.[PackrunTypeDescription] AS [SourceProductionRunType],
+  tonpl.[PlantingCode] AS [TippedOnProductionRunAreaCode], srcpl.[PlantingCode] AS [SourceProductionRunAreaCode],
+  tonsup.[SupplierCode] AS [TippedOnProductionRunGrowerCode], srcsup.[SupplierCode] AS [SourceProductionRunGrowerCode],
+  ton.[PackrunStatusID], ton.[TippedSummaryExportedToGardeLin], ton.[Active], pr.[GradeId], pr.[BrandID] AS [BrandId],
+  srcsup.[SupplierId], srcsup.[MarketerId]
+FROM [dbo].[Pallet] pa
+  INNER JOIN [dbo].[Packrun] ton ON ton.[PackrunId] = pa.[TippedPackrunId]
+  INNER JOIN [dbo].[Pack] pk ON pk.[PalletID] = pa.[PalletId]
+  INNER JOIN [dbo].[PackJob] pj ON pj.[PackJobID] = pk.[PackJobID]
+  INNER JOIN [dbo].[Packrun] src ON src.[PackrunId] = pj.[PackrunID]
+  LEFT JOIN [dbo].[Product] pr ON pr.[ProductId] = pk.[ProductID]
+  LEFT JOIN [dbo].[PackrunType] tont ON tont.[PackrunTypeID] = ton.[PackrunTypeID]
+  LEFT JOIN [dbo].[PackrunType] srct ON srct.[PackrunTypeID] = src.[PackrunTypeID]
+  LEFT JOIN [dbo].[Planting] tonpl ON tonpl.[PlantingId] = ton.[PlantingId]
+  LEFT JOIN [dbo].[SupplierModule] tonsm ON tonsm.[SupplierModuleId] = tonpl.[SupplierModuleId]
+  LEFT JOIN [dbo].[Supplier] tonsup ON tonsup.[SupplierId] = tonsm.[SupplierId]
+  LEFT JOIN [dbo].[Planting] srcpl ON srcpl.[PlantingId] = src.[PlantingId]
+  LEFT JOIN [dbo].[SupplierModule] srcsm ON srcsm.[SupplierModuleId] = srcpl.[SupplierModuleId]
+  LEFT JOIN [dbo].[Supplier] srcsup ON srcsup.[SupplierId] = srcsm.[SupplierId]
+WHERE pa.[DeletedDate] = '20991231';
+GO

@@ -186,6 +186,7 @@ Public Module WebApi
             New WebApiRequestHandler.WebApiRequestQuery With {.Type = RequestType.Transfer, .Status = RequestStatus.SentToSite}, errMsg)
         If requests Is Nothing Then Console.Error.WriteLine(errMsg) : Return 1
         Console.WriteLine($"{requests.Count} transfer requests: {String.Join(" ", requests.Select(Function(r) r.Reference))}")
+        SendingSiteRecords(sysArgs, "examples/data")
         Dim importer As New WebApiInventoryImporter(sysArgs)
         Return Report(importer.ProcessImport(requests, ExampleFacility(sysArgs, args(1)), False))
     End Function
@@ -324,6 +325,35 @@ Public Module WebApi
         Console.WriteLine($"packrun PR{stamp} ({packrunIds(0)}): summary of {pallet.PalletNumber}'s two packs; the pallet tipped onto packrun RT{stamp} ({packrunIds(1)})")
         Return packrunIds(0)
     End Function
+
+    ''' <summary>
+    ''' The records that the sending site's data (gardelin-transfer.json, gardelin-dispatches.json) names and that the
+    ''' receiving site keeps itself: master.sql's product APL-80, season 2026, exporter MKT1, growing region HB and the
+    ''' sending packhouse P1, a facility with its packer
+    ''' (made when missing; a packer's packs need a facility of it).
+    ''' </summary>
+    Public Sub SendingSiteRecords(ByVal sysArgs As ISystemArguments, ByVal dataFolder As String)
+        ExampleRecords.Master(sysArgs, dataFolder)
+        If CodeId(sysArgs, "Season", "SeasonCode", "2026") > 0 Then
+            sysArgs.Db.ExecuteNonQuery(sysArgs.Db.GetSqlStringCommand("UPDATE Season SET StartDate = '20260101', EndDate = '20261231' WHERE SeasonCode = '2026'"))
+        End If
+        ' Product.FetchList (the importer's product cache) lists only products with an EDI reporting unit and a secondary
+        ' label type (inner joins), which master.sql's APL-80 lacks: counted, with label type Standard.
+        sysArgs.Db.ExecuteNonQuery(sysArgs.Db.GetSqlStringCommand(
+            $"UPDATE Product SET EdiReportingUnitId = {CInt(EdiReportingUnit.EdiReportingUnitIndex.Count)}, SecondaryLabelTypeId = {CodeId(sysArgs, "LabelType", "LabelTypeDescription", "Standard")} WHERE ProductCode = 'APL-80'"))
+        CodeId(sysArgs, "Marketer", "MarketerCode", "MKT1")
+        CodeId(sysArgs, "GrowingRegion", "GrowingRegionCode", "HB")
+        Dim site As New Facility(sysArgs)
+        If site.OpenRecordByFacilityCode("P1").IsSuccessful Then Return
+        Dim packer As New Packer(sysArgs) With {.PackerCode = "P1", .PackerDescription = "Line One", .PackerPackingCode = "12",
+            .NextUniquePackNumber = 1, .NextUniquePalletNumber = 1, .BatchCreationRuleId = BatchCreationRule.BatchCreationRuleIndex.BatchPerPlanting}
+        packer.SaveRecord().ThrowIfError()
+        site.AddNew()
+        site.FacilityCode = "P1"
+        site.FacilityDescription = "Packhouse P1"
+        site.PackerId = CInt(packer.ID)
+        site.SaveRecord().ThrowIfError()
+    End Sub
 
     ''' <summary>The id of the [dbo] row with that code (or description), the row made with only it when missing.</summary>
     Private Function CodeId(ByVal sysArgs As ISystemArguments, ByVal table As String, ByVal codeColumn As String, ByVal code As String) As Integer

@@ -217,7 +217,9 @@ Public Class DorleZaConstants
     ''' AddToReworkRun
     ''' (Pack.AddPackToReworkRun) is the ReworkPack that Process_ReworkPack checks for, and PalletReworkPallet, which
     ''' Process sends to that handler, is ReworkPack too. PalletsRework (Pallet.ReworkPallet) is the PalletTypeRework that
-    ''' Process handles.
+    ''' Process handles. PackIntoInventory, with which Pack.CreatePack makes the packs that WebApiInventoryImporter
+    ''' imports, is NewPack; InventoryTransfer, with which the importer moves them onto their pallet
+    ''' (Pallet.MovePacksToPallet), is PalletisePack.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -327,7 +329,7 @@ Public Class DorleZaConstants
         IncreaseHandlingUnitSummary = 198
         InventoryAdjustment = 199
         InventoryCreation = 200
-        InventoryTransfer = 201
+        InventoryTransfer = PalletisePack
         InwardsLoad = 202
         InwardsPalletCreation = 203
         InwardsReceiptComplete = 204
@@ -383,7 +385,7 @@ Public Class DorleZaConstants
         PackDespatchCreation = 250
         PackDespatchDeletion = 251
         PackDowngrade = 252
-        PackIntoInventory = 253
+        PackIntoInventory = NewPack
         PackModify = 254
         PackPack = 255
         PackPackProductIssue = 256

@@ -5616,3 +5616,14 @@ FROM [dbo].[Pallet] pa
   LEFT JOIN [dbo].[Supplier] srcsup ON srcsup.[SupplierId] = srcsm.[SupplierId]
 WHERE pa.[DeletedDate] = '20991231';
 GO
+-- issue 24, GardeLin inventory import (011 WebApiInventoryImporter caches the transfer's products through 008
+-- Product.FetchList, which joins vw_ProductPalletTypePackagingMaterials on ProductId): each product's pallet types
+-- (ProductToPalletType) with the type's description, the packaging material set's description and the units per pallet.
+CREATE VIEW [dbo].[vw_ProductPalletTypePackagingMaterials] AS
+SELECT ppt.[ProductId], pt.[PalletTypeDescription] AS [PalletType], ms.[PackagingMaterialSetDescription] AS [PackagingMaterialSet],
+  ppt.[UnitsPerPallet]
+FROM [dbo].[ProductToPalletType] ppt
+  INNER JOIN [dbo].[PalletType] pt ON pt.[PalletTypeID] = ppt.[PalletTypeId]
+  LEFT JOIN [dbo].[PackagingMaterialSet] ms ON ms.[PackagingMaterialSetId] = ppt.[PackagingMaterialSetId]
+WHERE ppt.[DeletedDate] = '20991231';
+GO

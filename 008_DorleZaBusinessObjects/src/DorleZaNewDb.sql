@@ -5455,6 +5455,51 @@ FROM dbo.Pallet pa
   LEFT JOIN dbo.SupplierModule sm ON sm.SupplierModuleId = pl.SupplierModuleId
   LEFT JOIN dbo.Supplier s ON s.SupplierId = sm.SupplierId;
 GO
+-- the pallet roll-up (Pallet.RecalculatePalletLines, after packs move onto or off pallets: receipts, tipping, palletising,
+-- stock returns, reinstated packs): a pallet's lines are its packs that are neither deleted nor written off (write-offs have
+-- their own lines), one line a product, batch, pack job, QC lot, picker, pick rate, field pack quality, pack day, dates and
+-- fair trade flag, holding the count of its packs and their weight; the supplier's receipt is the pallet's inwards receipt.
+CREATE TYPE [dbo].[PalletId_TblType] AS TABLE ([PalletId] INT NOT NULL)
+GO
+CREATE PROCEDURE [dbo].[sp_BulkUpdatePalletLines] @PalletIds [dbo].[PalletId_TblType] READONLY AS
+BEGIN
+  DELETE FROM [dbo].[PalletLine] WHERE [PalletId] IN (SELECT [PalletId] FROM @PalletIds)
+  INSERT INTO [dbo].[PalletLine] ([PalletId], [ProductId], [BatchId], [PackJobId], [PackrunQcLotId], [PickerId], [PickRateId],
+    [FieldPackQualityId], [PackDate], [DisplayUntilDate], [BestBeforeDate], [HarvestDate], [Quantity], [Weight], [FairTrade],
+    [SupplierInwardsReceiptId])
+  SELECT p.[PalletID], p.[ProductID], p.[BatchId], p.[PackJobID], p.[PackrunQcLotId], p.[PickerId], p.[PickRateId],
+    p.[FieldPackQualityId], CAST(p.[PackedOnDate] AS DATE), p.[DisplayUntilDate], p.[BestBeforeDate], p.[HarvestDate], COUNT(*),
+    SUM(p.[Weight]), p.[FairTrade], CASE WHEN pa.[InwardsReceiptId] > 0 THEN pa.[InwardsReceiptId] ELSE 0 END
+  FROM [dbo].[Pack] p
+    JOIN [dbo].[Pallet] pa ON pa.[PalletId] = p.[PalletID]
+  WHERE p.[PalletID] IN (SELECT [PalletId] FROM @PalletIds) AND p.[DeletedDate] > GETDATE() AND p.[PackStatusID] NOT IN (4, 6)
+  GROUP BY p.[PalletID], p.[ProductID], p.[BatchId], p.[PackJobID], p.[PackrunQcLotId], p.[PickerId], p.[PickRateId],
+    p.[FieldPackQualityId], CAST(p.[PackedOnDate] AS DATE), p.[DisplayUntilDate], p.[BestBeforeDate], p.[HarvestDate], p.[FairTrade],
+    pa.[InwardsReceiptId]
+END
+GO
+CREATE PROCEDURE [dbo].[sp_UpdatePalletLines] @PalletId INT AS
+BEGIN
+  DECLARE @PalletIds [dbo].[PalletId_TblType]
+  INSERT INTO @PalletIds ([PalletId]) VALUES (@PalletId)
+  EXEC [dbo].[sp_BulkUpdatePalletLines] @PalletIds
+END
+GO
+-- issue 19 / coolstore moves (LocationRoom's MovePalletsToNewLocation, the data service's MovePalletsToNewLocation): the
+-- pallets as they are after the move, and a LocatePallet (37) transaction of the user holding each pallet at its new location.
+CREATE TYPE [dbo].[PalletLocation_TblType] AS TABLE ([PalletId] INT, [PalletNumber] NVARCHAR(MAX), [LocationRoomId] INT,
+  [LocationRoomAreaId] INT, [LocationRowId] INT, [LocationColumnId] INT, [LocationHeightId] INT, [PalletStatusId] INT)
+GO
+CREATE PROCEDURE [dbo].[sp_CreatePalletLocationTransaction] @Pallets [dbo].[PalletLocation_TblType] READONLY, @AppUserId INT AS
+BEGIN
+  INSERT INTO [dbo].[TransHeader] ([AppUserId], [ComputerName], [TransTypeId], [TransactionDate]) VALUES (@AppUserId, HOST_NAME(), 37, GETDATE())
+  DECLARE @TransHeaderId INT = SCOPE_IDENTITY()
+  INSERT INTO [dbo].[TransPallet] ([TransHeaderID], [PalletID], [PalletNumber], [PalletStatusID], [LocationRoomId], [LocationRoomAreaId],
+    [LocationRowId], [LocationColumnId], [LocationHeightId])
+  SELECT @TransHeaderId, [PalletId], [PalletNumber], [PalletStatusId], [LocationRoomId], [LocationRoomAreaId], [LocationRowId],
+    [LocationColumnId], [LocationHeightId]
+  FROM @Pallets
+END
 -- issue 24, GardeLin stock on hand export (010 SohWebApiExport.ExportSohData reads vw_StockOnHandWebApiData, and 008
 -- PalletIndicator.FetchListBySohPallets joins it): a row per pack (Quantity 1) on an in-store pallet (status 1), with
 -- its product, planting, grower (the planting's supplier), the packer of the pack's facility and the pallet's despatch.

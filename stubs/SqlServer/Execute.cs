@@ -1,6 +1,6 @@
 // Part of the stand-in for Microsoft SQL Server: running a T-SQL batch statement by statement on
 // MariaDB - control flow, variables, SELECT into output parameters, result sets, transactions,
-// USE/CREATE DATABASE/BACKUP and the few system procedures the project calls.
+// USE/CREATE DATABASE/BACKUP, the few system procedures the project calls and its own (Procedures.cs).
 using System;
 using System.Collections.Generic;
 using System.Data;
@@ -62,13 +62,16 @@ namespace SqlServerStandIn
         private int DoneToken { get { return _inProc ? 0xFF : 0xFD; } }
 
         /// <summary>Runs a batch; errors end it with an ERROR token. Returns false on error.</summary>
-        private bool RunBatch(string sql, Dictionary<string, Var> vars, bool inProc = false)
+        private bool RunBatch(string sql, Dictionary<string, Var> vars, bool inProc = false, List<Stmt> stmts = null)
         {
             _vars = vars ?? new Dictionary<string, Var>(StringComparer.OrdinalIgnoreCase);
             _inProc = inProc;
             try
             {
-                foreach (var s in Tsql.Parse(sql)) Run(s);
+                var t = stmts == null ? Tsql.Group(Tsql.Tokenize(sql)) : null;
+                int proc = t == null ? -1 : ProcedureKeyword(t);
+                if (proc > 0) CreateProcedure(sql, t, proc);
+                else foreach (var s in stmts ?? Tsql.Parse(t)) Run(s);
             }
             catch (ReturnSignal) { }
             catch (Exception e)
@@ -80,6 +83,7 @@ namespace SqlServerStandIn
                 if (!inProc) W.Done(0xFD, 0x02, 0, 0);
                 return false;
             }
+            finally { if (_tableVars.Count > 0) DropTableVars(); }
             if (!inProc) W.Done(0xFD, 0, 0, 0);
             return true;
         }
@@ -264,7 +268,9 @@ namespace SqlServerStandIn
         private void Dml(List<Tok> t)
         {
             t = new List<Tok>(t);
-            if (t.Any(k => k.Is("OUTPUT"))) throw new SqlError(156, "The OUTPUT clause is not supported by the SQL Server stand-in.");
+            int output = t.FindIndex(k => k.Is("OUTPUT"));
+            if (output > 0 && t[0].Is("UPDATE") && !t.Skip(output).Any(k => k.Is("deleted"))) { UpdateOutput(t, output); return; }
+            if (output > 0) throw new SqlError(156, "The OUTPUT clause is supported by the SQL Server stand-in only in UPDATE, with inserted values.");
             int cmd = t[0].Is("INSERT") ? 0xC3 : t[0].Is("DELETE") ? 0xC4 : 0xC5;
             if (t[0].Is("INSERT"))
             {
@@ -307,6 +313,35 @@ namespace SqlServerStandIn
             Done(cmd, rows);
         }
 
+        /// <summary>
+        /// UPDATE table SET ... OUTPUT inserted.col, ... [INTO target [(cols)]] [WHERE ...]: the rows' keys are read
+        /// first, then the update runs and the updated rows' columns go into the target or back as a result set.
+        /// </summary>
+        private void UpdateOutput(List<Tok> t, int output)
+        {
+            int set = t.FindIndex(k => k.Is("SET")), where = t.FindIndex(output, k => k.Is("WHERE")), into = t.FindIndex(output, k => k.Is("INTO"));
+            if (where < 0) where = t.Count;
+            if (into > where) into = -1;
+            if (t.Take(output).Any(k => k.Is("FROM"))) throw new SqlError(156, "UPDATE ... FROM with OUTPUT is not supported by the SQL Server stand-in.");
+            string table = Tr(t.GetRange(1, set - 1));
+            var raw = t.GetRange(output + 1, (into < 0 ? where : into) - output - 1);
+            var columns = new List<Tok>();
+            for (int i = 0; i < raw.Count; i++)
+                if (raw[i].Is("inserted") && i + 1 < raw.Count && raw[i + 1].IsOp(".")) i++;
+                else columns.Add(raw[i]);
+            string key = Convert.ToString(Query("SHOW KEYS FROM " + table + " WHERE Key_name = 'PRIMARY'")[0][4]);
+            string condition = Tr(t.Skip(where).ToList());
+            var keys = Query("SELECT " + Q(key) + " FROM " + table + " " + condition).Select(r => Convert.ToString(r[0], CultureInfo.InvariantCulture)).ToList();
+            var update = t.GetRange(0, output);
+            update.AddRange(t.Skip(where));
+            if (_fmtOnly) return;
+            long rows = Exec(Tr(update));
+            string select = "SELECT " + Tr(columns) + " FROM " + table + " WHERE " + (keys.Count == 0 ? "1 = 0" : Q(key) + " IN (" + string.Join(", ", keys.Select(Lit)) + ")");
+            if (into < 0) { using (var c = Command(select)) using (var rd = c.ExecuteReader()) SendResults(rd); }
+            else Exec("INSERT INTO " + Tr(t.GetRange(into + 1, where - into - 1)) + " " + select);
+            Done(0xC5, rows);
+        }
+
         // ---- variables ----
         private void Declare(List<Tok> t)
         {
@@ -314,7 +349,9 @@ namespace SqlServerStandIn
             {
                 if (d.Count < 2 || d[0].Kind != K.Var) throw new SqlError(102, "Incorrect syntax near 'DECLARE'.");
                 int at = d[1].Is("AS") ? 2 : 1;
-                if (d[at].Is("TABLE") || d[at].Is("CURSOR")) throw NotSupported(new List<Tok> { new Tok(K.Word, "DECLARE"), d[at] });
+                if (d[at].Is("CURSOR")) throw NotSupported(new List<Tok> { new Tok(K.Word, "DECLARE"), d[at] });
+                var columns = d[at].Is("TABLE") ? d[at + 1].Kids : ScalarTypes.Contains(d[at].Text) ? null : TableTypeColumns(TypeName(d, at));
+                if (columns != null) { _vars[d[0].Text] = NewTableVar(columns); continue; }
                 var v = new Var { Type = d[at].Text.ToLowerInvariant() };
                 int eq = d.FindIndex(k => k.IsOp("="));
                 _vars[d[0].Text] = v;
@@ -423,16 +460,18 @@ namespace SqlServerStandIn
                         return;
                     }
             }
-            throw new SqlError(2812, "Could not find stored procedure '" + string.Join(".", name) + "'. (The SQL Server stand-in has no stored procedures.)");
+            if (!ExecUserProcedure(name, args)) throw new SqlError(2812, "Could not find stored procedure '" + string.Join(".", name) + "'.");
         }
 
         private string DataDir() { return Convert.ToString(Scalar("SELECT @@datadir")); }
 
-        private void RunNested(string sql, Dictionary<string, Var> vars)
+        private void RunNested(string sql, Dictionary<string, Var> vars) { RunNested(Tsql.Parse(sql), vars); }
+
+        private void RunNested(List<Stmt> stmts, Dictionary<string, Var> vars)
         {
             var saved = _vars;
             _vars = vars;
-            try { foreach (var s in Tsql.Parse(sql)) Run(s); }
+            try { foreach (var s in stmts) Run(s); }
             catch (ReturnSignal) { }
             finally { _vars = saved; }
         }

@@ -194,9 +194,16 @@ Public Module WebApi
     ''' <summary>
     ''' gardelin-dispatch-import &lt;facility&gt; &lt;destination facility&gt;: the dispatches kept on the API (as a sending
     ''' site's dispatch export posted them) received from the facility (WebApiDispatchJsonImporter.ProcessImport), the
-    ''' destination facility being the answer to its prompt for each container.
+    ''' destination facility being the answer to its prompt for each container. The receipts' supplier is the EXAMPLE
+    ''' connection's default supplier, master.sql's SUP1 when it has none.
     ''' </summary>
     Public Function GardeLinDispatchImport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        SendingSiteRecords(sysArgs, "examples/data")
+        Dim connection = FindConnection(sysArgs)
+        If connection.DefaultSupplierId <= 0 Then
+            connection.DefaultSupplierId = CodeId(sysArgs, "Supplier", "SupplierCode", "SUP1")
+            If Not Saved(connection.SaveRecord()) Then Return 1
+        End If
         Dim helper = NewHelper(sysArgs)
         Dim response = helper.AuthenticatedGet(helper.GetUri(WebApiCommunicationHelper.ApiOperations.Dispatches))
         If Not response.IsSuccessStatusCode Then Console.Error.WriteLine(WebApiCommunicationHelper.GetResponseErrorMessage(response)) : Return 1
@@ -220,9 +227,25 @@ Public Module WebApi
         Return New WebApiCommunicationHelper(sysArgs, CInt(FindConnection(sysArgs).ID))
     End Function
 
-    ''' <summary>The facility of that code, made with a packer of its own when missing.</summary>
+    ''' <summary>
+    ''' The facility of that code, made when missing, with a packer of that code (pallets and packs are numbered by the
+    ''' facility's packer; packing codes, two digits, are unique: 20 and up here).
+    ''' </summary>
     Private Function ExampleFacility(ByVal sysArgs As ISystemArguments, ByVal code As String) As Facility
-        Return ExampleRecords.FacilityWithPacker(sysArgs, code)
+        Dim facility As New Facility(sysArgs)
+        If facility.OpenRecordByFacilityCode(code).Result <> IMethodResult.MethodResultStatus.Success Then
+            facility.AddNew()
+            facility.FacilityCode = code
+            facility.FacilityDescription = "Site " & code
+        End If
+        If facility.PackerId <= 0 Then
+            Dim packingCode = (20 + CInt(sysArgs.Db.ExecuteScalar(sysArgs.Db.GetSqlStringCommand("SELECT COUNT(*) FROM Packer")))).ToString()
+            Dim packer As New Packer(sysArgs) With {.PackerCode = code, .PackerDescription = code & " line", .PackerPackingCode = packingCode,
+                .NextUniquePackNumber = 1, .NextUniquePalletNumber = 1, .BatchCreationRuleId = BatchCreationRule.BatchCreationRuleIndex.BatchPerPlanting}
+            If Saved(packer.SaveRecord()) Then facility.PackerId = CInt(packer.ID)
+            Saved(facility.SaveRecord())
+        End If
+        Return facility
     End Function
 
     ''' <summary>

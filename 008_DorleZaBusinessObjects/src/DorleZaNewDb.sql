@@ -5500,6 +5500,7 @@ BEGIN
     [LocationColumnId], [LocationHeightId]
   FROM @Pallets
 END
+GO
 -- issue 24, GardeLin stock on hand export (010 SohWebApiExport.ExportSohData reads vw_StockOnHandWebApiData, and 008
 -- PalletIndicator.FetchListBySohPallets joins it): a row per pack (Quantity 1) on an in-store pallet (status 1), with
 -- its product, planting, grower (the planting's supplier), the packer of the pack's facility and the pallet's despatch.

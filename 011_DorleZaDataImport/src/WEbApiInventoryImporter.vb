@@ -293,7 +293,8 @@ Public Class WebApiInventoryImporter
         Dim errMsg As String = String.Empty
         Dim tm As New TransactionManager(_sysargs, tran) With {.UseBulkMethods = True}
         Dim newTransHeader As TransHeader = tm.CreateTransHeader(DorleZaConstants.TransTypeIndex.InventoryTransfer)
-        Dim packNumberList As List(Of String) = pallet.Packs.Select(Function(p) p.PackNumber).ToList()
+        ' Packs made with generated numbers are found by those (PackNumberDict), not by the incoming ones.
+        Dim packNumberList As List(Of String) = pallet.Packs.Select(Function(p) If(PackNumberDict.ContainsKey(p.PackNumber), PackNumberDict(p.PackNumber), p.PackNumber)).ToList()
         If Not _palletObj.MovePacksToPallet(pallet.PalletNumber, packNumberList, errMsg, tran, newTransHeader) _
         Then
             result = New MethodResult(ResultStatus.UnknownError, errMsg)

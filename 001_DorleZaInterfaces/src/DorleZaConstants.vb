@@ -233,6 +233,9 @@ Public Class DorleZaConstants
     ''' Process sends to the same handler, where any other type undespatches the pallet and its packs.
     ''' Process handles. PayrollExportPack (Pack.ExportPacksToPayroll, the payroll exports' packs marked exported) is the
     ''' PayrollId_export that Process_PayrollExport handles.
+    ''' Process handles. PackIntoInventory, with which Pack.CreatePack makes the packs that WebApiInventoryImporter
+    ''' imports, is NewPack; InventoryTransfer, with which the importer moves them onto their pallet
+    ''' (Pallet.MovePacksToPallet), is PalletisePack.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -342,7 +345,7 @@ Public Class DorleZaConstants
         IncreaseHandlingUnitSummary = 198
         InventoryAdjustment = 199
         InventoryCreation = 200
-        InventoryTransfer = 201
+        InventoryTransfer = PalletisePack
         InwardsLoad = 202
         InwardsPalletCreation = 203
         InwardsReceiptComplete = 204
@@ -398,7 +401,7 @@ Public Class DorleZaConstants
         PackDespatchCreation = 250
         PackDespatchDeletion = 251
         PackDowngrade = 252
-        PackIntoInventory = 253
+        PackIntoInventory = NewPack
         PackModify = 254
         PackPack = 255
         PackPackProductIssue = 256

@@ -231,9 +231,9 @@ Public Class DorleZaConstants
     ''' handler Process_PalletDespatch despatches a pallet only for PalletDispatch and its packs only for BulkPalletDespatch
     ''' (or DespatchLine), is PalletDespatch, and so is BulkPalletDespatch; UndespatchPallet is PalletDespatchPallet, which
     ''' Process sends to the same handler, where any other type undespatches the pallet and its packs.
-    ''' Process handles. PayrollExportPack (Pack.ExportPacksToPayroll, the payroll exports' packs marked exported) is the
+    ''' PayrollExportPack (Pack.ExportPacksToPayroll, the payroll exports' packs marked exported) is the
     ''' PayrollId_export that Process_PayrollExport handles.
-    ''' Process handles. PackIntoInventory, with which Pack.CreatePack makes the packs that WebApiInventoryImporter
+    ''' PackIntoInventory, with which Pack.CreatePack makes the packs that WebApiInventoryImporter
     ''' imports, is NewPack; InventoryTransfer, with which the importer moves them onto their pallet
     ''' (Pallet.MovePacksToPallet), is PalletisePack.
     ''' </summary>

@@ -74,7 +74,7 @@ Public Module ExportExamples
     ''' <summary>
     ''' The field packs (buckets) that a receipt of a grower's bins would record for the pickers of a payroll season:
     ''' two a picker, numbered by Picker.GenerateFieldPackNumbers, picked today at pick rate A from master.sql's
-    ''' planting ORCH1-ROY, of quality OK; made when no pack of the season's pickers exists.
+    ''' planting ORCH2-ROY, of quality OK; made when no pack of the season's pickers exists.
     ''' </summary>
     Private Sub FieldPacks(ByVal sysArgs As ISystemArguments, ByVal seasonId As Integer)
         ExampleRecords.Master(sysArgs, "examples/data")
@@ -89,7 +89,7 @@ Public Module ExportExamples
         Dim rateId = PackingLine.Insert(sysArgs, "PickRate", "PickRateCode", "A", "PickRateDescription", "Grade A picking", "PayrollCode", "PIECE-A")
         Dim qualityId = PackingLine.Insert(sysArgs, "FieldPackQuality", "FieldPackQualityCode", "OK", "FieldPackQualityDescription", "Good bucket", "ExportCode", "N")
         Dim planting As New Planting(sysArgs)
-        planting.OpenRecordByFilterArguments(New Planting.FilterArguments With {.PlantingCode = "ORCH1-ROY"}).ThrowIfError()
+        planting.OpenRecordByFilterArguments(New Planting.FilterArguments With {.PlantingCode = "ORCH2-ROY"}).ThrowIfError()
         Dim plantingId = CInt(planting.ID)
         Dim picker As New Picker(sysArgs)
         For Each pickerId In pickerIds

@@ -6,7 +6,8 @@
 -- the banking export, SUP1's bank account and its payment invoice GP-1001 in pool POOL1, paid from the account
 -- of the pool's online banking code GROW, and a packing charge (cost type PACK) on it for the accounting export; for
 -- the despatch EDI file, FRESHCO's group on the SmartFresh format (3) and its order SO-2001 with despatch D-2001 of
--- pallet 880000201, four packs of APL-80 from ORCH1's Royal Gala planting ORCH1-ROY packed on packrun R2001.
+-- pallet 880000201, four packs of APL-80 from grower SUP2's orchard ORCH2 (its Royal Gala planting ORCH2-ROY, which
+-- the payroll example's field packs come from too) packed on packrun R2001.
 -- One statement per GO.
 INSERT INTO [dbo].[Entity] ([EntityCode], [EntityName], [EntityTypeId]) VALUES ('SUP1', 'Orchard Supplies Ltd', 1)
 GO
@@ -97,12 +98,20 @@ INSERT INTO [dbo].[PaymentInvoiceCostLine] ([PaymentInvoiceId], [CostTypeId], [P
 SELECT i.[PaymentInvoiceId], c.[CostTypeId], p.[ProductId], 100, 1.5, 150 FROM [dbo].[PaymentInvoice] i, [dbo].[CostType] c, [dbo].[Product] p
 WHERE i.[InvoiceNumber] = 'GP-1001' AND c.[CostTypeCode] = 'PACK' AND p.[ProductCode] = 'APL-80'
 GO
+INSERT INTO [dbo].[Entity] ([EntityCode], [EntityName], [EntityTypeId]) VALUES ('SUP2', 'Hillside Growers Ltd', 1)
+GO
+INSERT INTO [dbo].[Supplier] ([EntityId], [SupplierCode], [SupplierDescription])
+SELECT [EntityId], 'SUP2', 'Hillside Growers Ltd' FROM [dbo].[Entity] WHERE [EntityCode] = 'SUP2'
+GO
+INSERT INTO [dbo].[SupplierModule] ([SupplierId], [SupplierModuleCode], [SupplierModuleDescription], [SupplierModuleAlias])
+SELECT [SupplierId], 'ORCH2', 'Hill block', 'ORCH2' FROM [dbo].[Supplier] WHERE [SupplierCode] = 'SUP2'
+GO
 INSERT INTO [dbo].[Planting] ([SupplierModuleId], [ProduceId], [VarietyId], [PlantingCode])
-SELECT m.[SupplierModuleId], v.[ProduceId], v.[VarietyId], 'ORCH1-ROY' FROM [dbo].[SupplierModule] m, [dbo].[Variety] v
-WHERE m.[SupplierModuleCode] = 'ORCH1' AND v.[VarietyCode] = 'ROY'
+SELECT m.[SupplierModuleId], v.[ProduceId], v.[VarietyId], 'ORCH2-ROY' FROM [dbo].[SupplierModule] m, [dbo].[Variety] v
+WHERE m.[SupplierModuleCode] = 'ORCH2' AND v.[VarietyCode] = 'ROY'
 GO
 INSERT INTO [dbo].[Packrun] ([PackrunCode], [PlantingId], [PackrunTypeID], [StartDateTime], [EndDateTime])
-SELECT 'R2001', [PlantingId], 9, '2026-12-03T07:00:00', '2026-12-03T15:00:00' FROM [dbo].[Planting] WHERE [PlantingCode] = 'ORCH1-ROY'
+SELECT 'R2001', [PlantingId], 9, '2026-12-03T07:00:00', '2026-12-03T15:00:00' FROM [dbo].[Planting] WHERE [PlantingCode] = 'ORCH2-ROY'
 GO
 INSERT INTO [dbo].[PackJob] ([PackrunID], [ProductID], [PackedOnDate])
 SELECT r.[PackrunId], p.[ProductId], '20261203' FROM [dbo].[Packrun] r, [dbo].[Product] p WHERE r.[PackrunCode] = 'R2001' AND p.[ProductCode] = 'APL-80'

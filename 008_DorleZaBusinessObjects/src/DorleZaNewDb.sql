@@ -5715,13 +5715,13 @@ GO
 -- issue 20 / packout report (016 CombinedPackoutReportFactory, RunPackoutReportBRADANORCombined): what a packrun packed, one
 -- row a packrun and product with its packs' count, weight and TCEs and the run's totals; grade, size, handling unit,
 -- product group, variety and produce of the product; batch, planting, orchard, grower and season of the packrun.
--- Packout is the row's share of the run's packed weight (%). No table holds a grower's mailing address lines: NULL.
+-- No table holds a packout figure or a grower's mailing address lines: NULL.
 CREATE VIEW [dbo].[vw_RunPackoutSummaryReport] AS
 SELECT prn.[PackrunId], prn.[StartDateTime], prn.[EndDateTime], t.[TotalPackedQuantity], t.[TotalPackedWeight], t.[TotalTCEs],
   prn.[PackrunCode], prt.[PackrunTypeDescription], f.[FacilityCode], f.[FacilityDescription], g.[GradeId], g.[GradeCode],
   g.[GradeDescription], h.[HandlingUnitCode], h.[HandlingUnitDescription], ps.[ProductSizeCode], ps.[ProductSizeDescription],
   SUM(pk.[Weight]) AS [PackedWeight], COUNT(pk.[PackID]) AS [PackedQuantity],
-  CASE WHEN t.[TotalPackedWeight] = 0 THEN 0 ELSE SUM(pk.[Weight]) * 100 / t.[TotalPackedWeight] END AS [Packout],
+  CAST(NULL AS DECIMAL(18,4)) AS [Packout],
   pl.[PlantingCode], b.[BatchCode], sm.[SupplierModuleCode], s.[SupplierCode], s.[SupplierDescription], p.[FruitPerPack],
   g.[Marketable], g.[IsRegrade], ps.[MMCount], ps.[MMCountMax], ps.[MMCountMin], g.[IncludeInSizeProfile], v.[VarietyDescription],
   pd.[ProduceDescription], prn.[PackrunTypeID], pct.[PackrunChargeTypeDescription], prn.[PackrunChargeTypeId],

@@ -5985,3 +5985,11 @@ FROM [dbo].[ProductToPalletType] ppt
   LEFT JOIN [dbo].[PackagingMaterialSet] ms ON ms.[PackagingMaterialSetId] = ppt.[PackagingMaterialSetId]
 WHERE ppt.[DeletedDate] = '20991231';
 GO
+-- the sort key of order line numbers, packrun codes and pallet numbers (Order.9, ReportDataFactory, the packrun invoice lines,
+-- vw_DeclarationOfIntentReport, the SmartFresh despatch EDI export ORDER BY it): the text right-aligned in twenty characters
+-- padded with zeros, so that numbers sort by value ('2' before '10') and shorter codes before longer ones.
+CREATE FUNCTION [dbo].[fnSortNumericAlpha] (@Value NVARCHAR(100)) RETURNS NVARCHAR(100) AS
+BEGIN
+  RETURN RIGHT('00000000000000000000' + ISNULL(@Value, ''), 20)
+END
+GO

@@ -74,7 +74,7 @@ namespace SqlServerStandIn
                         Exec("CREATE " + (unique ? "UNIQUE " : "") + Tr(t.Skip(at).ToList()));
                         return;
                     }
-                case "CREATE TYPE": case "DROP TYPE": case "DROP PROCEDURE": case "DROP PROC":
+                case "CREATE TYPE": case "DROP TYPE": case "DROP PROCEDURE": case "DROP PROC": case "DROP FUNCTION":
                     TypeOrProcedureDdl(t, at);
                     return;
                 case "DROP TABLE": case "DROP VIEW": case "DROP INDEX":

@@ -70,7 +70,8 @@ namespace SqlServerStandIn
             {
                 var t = stmts == null ? Tsql.Group(Tsql.Tokenize(sql)) : null;
                 int proc = t == null ? -1 : ProcedureKeyword(t);
-                if (proc > 0) CreateProcedure(sql, t, proc);
+                if (proc > 0 && t[proc].Is("FUNCTION")) CreateFunction(t, proc);
+                else if (proc > 0) CreateProcedure(sql, t, proc);
                 else foreach (var s in stmts ?? Tsql.Parse(t)) Run(s);
             }
             catch (ReturnSignal) { }

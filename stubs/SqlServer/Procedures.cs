@@ -1,4 +1,4 @@
-// Part of the stand-in for Microsoft SQL Server: the project's own stored procedures and table types.
+// Part of the stand-in for Microsoft SQL Server: the project's own stored procedures, table types and scalar functions.
 // A definition's T-SQL text is kept as the comment of an empty MariaDB procedure (a table type's under
 // the name "type$<name>"); a procedure runs as a nested batch with its parameters as variables, and a
 // table variable or table-valued parameter is a temporary table.
@@ -26,7 +26,7 @@ namespace SqlServerStandIn
         private static int ProcedureKeyword(List<Tok> t)
         {
             int at = t.Count > 2 && t[0].Is("CREATE") && t[1].Is("OR") ? 3 : 1;
-            return t.Count > at && (t[0].Is("CREATE") || t[0].Is("ALTER")) && (t[at].Is("PROC") || t[at].Is("PROCEDURE")) ? at : -1;
+            return t.Count > at && (t[0].Is("CREATE") || t[0].Is("ALTER")) && (t[at].Is("PROC") || t[at].Is("PROCEDURE") || t[at].Is("FUNCTION")) ? at : -1;
         }
 
         private void CreateProcedure(string sql, List<Tok> t, int at)
@@ -37,6 +37,45 @@ namespace SqlServerStandIn
             if (!replace && Routine(name[0], name[1]) != null) throw new SqlError(2714, "There is already an object named '" + name[3] + "' in the database.");
             StoreRoutine(name[0], name[1], sql);
             if (_tranCount > 0) Exec("START TRANSACTION");   // MariaDB commits around DDL
+        }
+
+        /// <summary>
+        /// CREATE [OR ALTER] | ALTER FUNCTION name (@p type, ...) RETURNS type AS [BEGIN] RETURN expression [END]: a MariaDB
+        /// function returning the same expression, its parameters named without the @.
+        /// </summary>
+        private void CreateFunction(List<Tok> t, int at)
+        {
+            int end;
+            var name = ObjectName(t, at + 1, out end);
+            int returns = t.FindIndex(end, k => k.Is("RETURNS")), asAt = t.FindIndex(returns, k => k.Is("AS"));
+            var body = t.Skip(asAt + 1).ToList();
+            if (body.Count > 2 && body[0].Is("BEGIN") && body[body.Count - 1].Is("END")) body = body.GetRange(1, body.Count - 2);
+            if (body.Count < 2 || !body[0].Is("RETURN") || body.Skip(1).Any(k => k.IsOp(";")))
+                throw new SqlError(156, "Only scalar functions of one RETURN expression are supported by the SQL Server stand-in.");
+            var saved = _vars;
+            _vars = new Dictionary<string, Var>(StringComparer.OrdinalIgnoreCase);
+            try
+            {
+                var ps = Tsql.SplitCommas(t[end].Kids).Select(p =>
+                {
+                    _vars[p[0].Text] = new Var { Type = p[1].Text.ToLowerInvariant(), Value = p[0].Text.Substring(1), Parameter = true };
+                    return Q(p[0].Text.Substring(1)) + " " + MariaType(p.Skip(1).ToList());
+                }).ToList();
+                Exec("CREATE " + (t[0].Is("ALTER") || t[1].Is("OR") ? "OR REPLACE " : "") + "FUNCTION " + Q(name[0]) + "." + Q(name[1]) + "(" + string.Join(", ", ps)
+                     + ") RETURNS " + MariaType(t.GetRange(returns + 1, asAt - returns - 1)) + " DETERMINISTIC RETURN " + Tr(body.Skip(1).ToList()));
+            }
+            finally { _vars = saved; }
+            if (_tranCount > 0) Exec("START TRANSACTION");
+        }
+
+        /// <summary>The MariaDB type of a T-SQL type, as a column of it would have.</summary>
+        private string MariaType(List<Tok> type)
+        {
+            var d = new List<Tok> { new Tok(K.Word, "x") };
+            d.AddRange(type.Where(k => !k.Is("READONLY")));
+            bool rowversion, identity; long seed;
+            string def = ColumnDef(d, new List<string>(), out rowversion, out identity, out seed);
+            return def.Substring(4, def.IndexOf(" COMMENT ", StringComparison.Ordinal) - 4).Trim();
         }
 
         private void StoreRoutine(string db, string name, string text)
@@ -50,12 +89,13 @@ namespace SqlServerStandIn
             return r.Count == 0 ? null : Convert.ToString(r[0][0]);
         }
 
-        /// <summary>CREATE TYPE name AS TABLE (...) and DROP TYPE / DROP PROCEDURE.</summary>
+        /// <summary>CREATE TYPE name AS TABLE (...) and DROP TYPE / PROCEDURE / FUNCTION.</summary>
         private void TypeOrProcedureDdl(List<Tok> t, int at)
         {
             int end;
             bool ifExists = t[0].Is("DROP") && t.Count > at + 2 && t[at + 1].Is("IF") && t[at + 2].Is("EXISTS");
             var name = ObjectName(t, at + (ifExists ? 3 : 1), out end);
+            if (t[at].Is("FUNCTION")) { Exec("DROP FUNCTION " + (ifExists ? "IF EXISTS " : "") + Q(name[0]) + "." + Q(name[1])); return; }
             bool type = t[at].Is("TYPE");
             string routine = (type ? "type$" : "") + name[1];
             if (t[0].Is("DROP"))

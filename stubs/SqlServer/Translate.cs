@@ -27,7 +27,7 @@ namespace SqlServerStandIn
         private HashSet<string> _schemas;
         private long _rowCount;
 
-        internal sealed class Var { public string Type; public object Value; }
+        internal sealed class Var { public string Type; public object Value; public bool Parameter; }   // Parameter: a function's parameter, named by Value
 
         private string Db(string catalog, string schema) { return (catalog + "$" + (string.IsNullOrEmpty(schema) ? "dbo" : schema)).ToLowerInvariant(); }
         private static string Q(string name) { return "`" + name.Replace("`", "``") + "`"; }
@@ -291,6 +291,7 @@ namespace SqlServerStandIn
             }
             Var v;
             if (!_vars.TryGetValue(name, out v)) throw new SqlError(137, "Must declare the scalar variable \"" + name + "\".");
+            if (v.Parameter) return new Tok(K.Raw, Q((string)v.Value)) { Stringy = new[] { "char", "varchar", "nchar", "nvarchar", "text", "ntext", "sysname", "xml" }.Contains(v.Type) };
             return v.Type == "table" ? new Tok(K.Raw, Q((string)v.Value)) : Literal(v.Value);
         }
 

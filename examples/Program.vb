@@ -48,7 +48,8 @@ Public Module Program
         {"accounting-export", AddressOf ExportExamples.AccountingExport},
         {"bc-import", AddressOf Accounting.BusinessCentralImportCommand},
         {"bc-packaging-receipts", AddressOf Accounting.PackagingReceiptImportCommand},
-        {"alratra-upload", AddressOf Accounting.AlratraUploadCommand}
+        {"alratra-upload", AddressOf Accounting.AlratraUploadCommand},
+        {"freshpack-kiwi-import", AddressOf FreshPackKiwiExamples.FreshPackKiwiImport}
     }
 
     Public Function Main(ByVal args() As String) As Integer

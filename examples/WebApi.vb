@@ -231,7 +231,7 @@ Public Module WebApi
     ''' The facility of that code, made when missing, with a packer of that code (pallets and packs are numbered by the
     ''' facility's packer; packing codes, two digits, are unique: 20 and up here).
     ''' </summary>
-    Private Function ExampleFacility(ByVal sysArgs As ISystemArguments, ByVal code As String) As Facility
+    Friend Function ExampleFacility(ByVal sysArgs As ISystemArguments, ByVal code As String) As Facility
         Dim facility As New Facility(sysArgs)
         If facility.OpenRecordByFacilityCode(code).Result <> IMethodResult.MethodResultStatus.Success Then
             facility.AddNew()
@@ -379,7 +379,7 @@ Public Module WebApi
     End Sub
 
     ''' <summary>The id of the [dbo] row with that code (or description), the row made with only it when missing.</summary>
-    Private Function CodeId(ByVal sysArgs As ISystemArguments, ByVal table As String, ByVal codeColumn As String, ByVal code As String) As Integer
+    Friend Function CodeId(ByVal sysArgs As ISystemArguments, ByVal table As String, ByVal codeColumn As String, ByVal code As String) As Integer
         Using cmd = sysArgs.Db.GetSqlStringCommand($"SELECT MIN({table}Id) FROM [dbo].[{table}] WHERE {codeColumn} = @code")
             sysArgs.Db.AddInParameter(cmd, "code", DbType.String, code)
             Dim id = sysArgs.Db.ExecuteScalar(cmd)

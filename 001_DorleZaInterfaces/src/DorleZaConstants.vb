@@ -219,7 +219,8 @@ Public Class DorleZaConstants
     ''' Process sends to that handler, is ReworkPack too. PalletsRework (Pallet.ReworkPallet) is the PalletTypeRework that
     ''' Process handles. PackIntoInventory, with which Pack.CreatePack makes the packs that WebApiInventoryImporter
     ''' imports, is NewPack; InventoryTransfer, with which the importer moves them onto their pallet
-    ''' (Pallet.MovePacksToPallet), is PalletisePack.
+    ''' (Pallet.MovePacksToPallet), is PalletisePack; so is CreateInventory, with which FreshPackKiwiPalletProcess moves
+    ''' the packs it imports onto their pallet.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -264,7 +265,7 @@ Public Class DorleZaConstants
         CreateCustomerDespatch = 135
         CreateEmptyBin = 136
         CreateIntercoDespatch = 137
-        CreateInventory = 138
+        CreateInventory = PalletisePack
         CreateOrAmendPalletTemperature = 139
         CreatePackaging = 140
         CreatePacks = NewPack

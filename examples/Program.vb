@@ -49,7 +49,9 @@ Public Module Program
         {"bc-import", AddressOf Accounting.BusinessCentralImportCommand},
         {"bc-packaging-receipts", AddressOf Accounting.PackagingReceiptImportCommand},
         {"alratra-upload", AddressOf Accounting.AlratraUploadCommand},
-        {"freshpack-kiwi-import", AddressOf FreshPackKiwiExamples.FreshPackKiwiImport}
+        {"freshpack-kiwi-import", AddressOf FreshPackKiwiExamples.FreshPackKiwiImport},
+        {"gardelin-sync-masterdata-export", AddressOf DataSyncExamples.MasterDataExport},
+        {"gardelin-sync-masterdata-fetch", AddressOf DataSyncExamples.MasterDataFetch}
     }
 
     Public Function Main(ByVal args() As String) As Integer

@@ -38,4 +38,33 @@ Public Module DataSyncExamples
         Return 0
     End Function
 
+    ''' <summary>
+    ''' gardelin-sync-dispatch &lt;service url&gt; &lt;despatch id | facility&gt;: DispatchDataSync.SyncData sends the despatch's
+    ''' pallets, lines, runs, shipment, containers and invoice (in a transaction, as its callers run it); given a facility,
+    ''' a sale's despatch of a new pallet is made first (WebApi.ExampleDespatch).
+    ''' </summary>
+    Public Function DispatchSync(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Registry.AppReg(sysArgs).GardeLinWebService = args(0)
+        Dim despatchId As Integer
+        If Not Integer.TryParse(args(1), despatchId) Then despatchId = WebApi.ExampleDespatch(sysArgs, "examples/data", args(1))
+        Dim sync As New DispatchDataSync()
+        AddHandler sync.ReportProgress, Sub(p, m) Console.WriteLine(m)
+        Dim result As IMethodResult
+        Using conn = sysArgs.Db.CreateConnection()
+            conn.Open()
+            Dim tran = conn.BeginTransaction()
+            result = sync.SyncData(sysArgs, despatchId, tran, False)
+            If result.Result = IMethodResult.MethodResultStatus.Successful Then tran.Commit() Else tran.Rollback()
+        End Using
+        Console.WriteLine(If(result.Result = IMethodResult.MethodResultStatus.Successful, "done", $"failed ({CInt(result.Result)}): {result.ErrorMessage}"))
+        Return If(result.Result = IMethodResult.MethodResultStatus.Successful, 0, 1)
+    End Function
+
+    ''' <summary>gardelin-sync-dispatch-address &lt;service url&gt; &lt;dispatch number&gt;: SalesOrderDetailsImport.GetSalesDespatchAddress.</summary>
+    Public Function DispatchAddress(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        Registry.AppReg(sysArgs).GardeLinWebService = args(0)
+        Console.WriteLine($"{args(1)}: {New SalesOrderDetailsImport().GetSalesDespatchAddress(sysArgs, args(1))}")
+        Return 0
+    End Function
+
 End Module

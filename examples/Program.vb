@@ -51,7 +51,9 @@ Public Module Program
         {"alratra-upload", AddressOf Accounting.AlratraUploadCommand},
         {"freshpack-kiwi-import", AddressOf FreshPackKiwiExamples.FreshPackKiwiImport},
         {"gardelin-sync-masterdata-export", AddressOf DataSyncExamples.MasterDataExport},
-        {"gardelin-sync-masterdata-fetch", AddressOf DataSyncExamples.MasterDataFetch}
+        {"gardelin-sync-masterdata-fetch", AddressOf DataSyncExamples.MasterDataFetch},
+        {"gardelin-sync-dispatch", AddressOf DataSyncExamples.DispatchSync},
+        {"gardelin-sync-dispatch-address", AddressOf DataSyncExamples.DispatchAddress}
     }
 
     Public Function Main(ByVal args() As String) As Integer

@@ -288,10 +288,10 @@ Public Module WebApi
     End Function
 
     ''' <summary>
-    ''' A sale (order type 1) to master.sql's FRESHCO, market EU, exporter MKT1, shipped from the facility by FRT1 in a
-    ''' 40 ft reefer, of a new in-store pallet of the facility (ExampleStock) packed on a packrun (type Standard, packing
-    ''' attribute STD): its order, order line, despatch, despatch pallet and packs; the pallet made Despatched. Returns the
-    ''' despatch's id.
+    ''' A sale (order type 1) to master.sql's FRESHCO (delivery address GardeLin code FRESHCO-DC), market EU, exporter MKT1,
+    ''' shipped from the facility by FRT1 in a 40 ft reefer, of a new in-store pallet of the facility (ExampleStock) packed
+    ''' on a packrun (type Standard, packing attribute STD): its order, order line, despatch, despatch pallet and packs;
+    ''' the pallet made Despatched. Returns the despatch's id.
     ''' </summary>
     Public Function ExampleDespatch(ByVal sysArgs As ISystemArguments, ByVal dataFolder As String, ByVal facilityCode As String) As Integer
         Dim stamp As String = Now.ToString("MMddHHmmss")
@@ -304,6 +304,7 @@ Public Module WebApi
         Dim orderId = PackingLine.Insert(sysArgs, "Order", "CustomerID", CodeId(sysArgs, "Customer", "CustomerCode", "FRESHCO"), "OrderTypeID", 1, "OrderNumber", "SO" & stamp,
             "PONumber", "PO" & stamp, "FacilityId", facilityId, "MarketId", CodeId(sysArgs, "Market", "MarketCode", "EU"), "MarketerId", CodeId(sysArgs, "Marketer", "MarketerCode", "MKT1"))
         Dim addressId = CInt(sysArgs.Db.ExecuteScalar(sysArgs.Db.GetSqlStringCommand("SELECT MIN(a.EntityAddressId) FROM EntityAddress a INNER JOIN Customer c ON c.EntityID = a.EntityId WHERE c.CustomerCode = 'FRESHCO'")))
+        sysArgs.Db.ExecuteNonQuery(sysArgs.Db.GetSqlStringCommand($"UPDATE EntityAddress SET GardeLinCode = 'FRESHCO-DC' WHERE EntityAddressId = {addressId} AND GardeLinCode = ''"))
         Dim despatchId = PackingLine.Insert(sysArgs, "Despatch", "DespatchRef", "GD" & stamp, "DespatchDate", today, "OrderID", orderId, "EntityAddressID", addressId,
             "SourceFacilityId", facilityId, "LocalTransportCompanyID", CodeId(sysArgs, "TransportCompany", "TransportCompanyCode", "FRT1"),
             "ContainerTypeId", CodeId(sysArgs, "ContainerType", "ContainerTypeCode", "40RF"), "ContainerNumber", "MSKU" & stamp.Substring(3), "SealNumber", "S" & stamp,

@@ -1,0 +1,129 @@
+Imports DorleZa.ApplicationLogic.NotificationHandlers
+Imports DorleZa.BusinessObjects
+Imports DorleZa.DataExport
+Imports Torvovia.Core
+Imports Torvovia.Interfaces
+Imports Xunit
+
+''' <summary>
+''' 010's jobs that send to the GardeLin data sync WCF service, against its stand-in (stubs/GardeLinDataSync, run as its
+''' own process: a service hosted in the test process leaves an ambient transaction on the threads it dispatched on) at
+''' AppRegistry's GardeLinWebService, on a new catalog with the examples' records (examples/data, examples/WebApi.vb).
+''' </summary>
+Public Class GardeLinDataSyncExportTests
+    Implements IClassFixture(Of GardeLinDataSyncExportTests.Catalog)
+
+    ''' <summary>A new catalog with the DorleZa tables and master.sql's records.</summary>
+    Public NotInheritable Class Catalog
+        Public ReadOnly App As New CoreApplication(
+            $"Data Source=127.0.0.1,1433;Initial Catalog=DorleZaTest{Guid.NewGuid().ToString("N").Substring(0, 8)};User ID=sa;Password=sa", False)
+        Public ReadOnly ExampleData As String
+
+        Public Sub New()
+            Dim installed = DorleZaApplication.InstallAndRegister(App.SysArgs)
+            If installed.Result <> IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException(installed.ErrorMessage)
+            NotificationRegistry.Register(App)
+            App.SysArgs.AppUserId = 1
+            Dim dir = New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+            Do Until IO.File.Exists(IO.Path.Combine(dir.FullName, "examples", "data", "master.sql"))
+                dir = dir.Parent
+            Loop
+            ExampleData = IO.Path.Combine(dir.FullName, "examples", "data")
+            DorleZaExamples.ExampleRecords.Master(App.SysArgs, ExampleData)
+        End Sub
+    End Class
+
+    ''' <summary>The stand-in's process on a free port with a data folder of its own, and what it keeps there.</summary>
+    Private NotInheritable Class StandIn
+        Implements IDisposable
+        Public ReadOnly Url As String
+        Public ReadOnly DataDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "datasync-" & Guid.NewGuid().ToString("N"))
+        Private ReadOnly _process As Process
+
+        Public Sub New()
+            Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            probe.Start() : Dim port = CType(probe.LocalEndpoint, Net.IPEndPoint).Port : probe.Stop()
+            Url = $"http://127.0.0.1:{port}/GardeLinDataSync.svc"
+            Dim exe = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "GardeLinDataSyncStandIn.exe")
+            _process = Process.Start(New ProcessStartInfo("mono", $"""{exe}"" --listen http://127.0.0.1:{port} --data ""{DataDir}""") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Assert.StartsWith("GardeLin data sync stand-in on", _process.StandardOutput.ReadLine())
+        End Sub
+
+        ''' <summary>The rows of a table of what the stand-in kept (masterdata.xml or datasync.xml).</summary>
+        Public Function Kept(ByVal file As String, ByVal table As String) As DataRow()
+            Dim data As New DataSet()
+            data.ReadXml(IO.Path.Combine(DataDir, file), XmlReadMode.ReadSchema)
+            Return If(data.Tables.Contains(table), data.Tables(table).Select(), {})
+        End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            _process.Kill()
+            _process.WaitForExit()
+            IO.Directory.Delete(DataDir, True)
+        End Sub
+    End Class
+
+    Private ReadOnly _catalog As Catalog
+    Private ReadOnly _sysArgs As ISystemArguments
+
+    Public Sub New(ByVal catalog As Catalog)
+        _catalog = catalog
+        _sysArgs = catalog.App.SysArgs
+    End Sub
+
+    ''' <summary>Runs GardeLinMasterDataExport.ExportMasterData for the tables; returns its error, Nothing when it completed.</summary>
+    Private Function ExportMasterData(ByVal ParamArray tables() As String) As String
+        Dim failed As String = Nothing
+        Dim completed As Boolean
+        Dim export As New GardeLinMasterDataExport(_sysArgs) With {.TablesToExport = tables.ToList()}
+        AddHandler export.ExportError, Sub(m) failed = m
+        AddHandler export.ExportComplete, Sub() completed = True
+        export.ExportMasterData()
+        Assert.True(completed Xor failed IsNot Nothing)
+        Return failed
+    End Function
+
+    <Fact>
+    Public Sub MasterDataExportSendsTheTablesWhichTheServiceKeeps()
+        Using host As New StandIn()
+            Registry.AppReg(_sysArgs).GardeLinWebService = host.Url
+
+            Assert.Null(ExportMasterData("Variety"))
+
+            Dim kept = host.Kept("masterdata.xml", "Variety").Single(Function(r) CStr(r("VarietyCode")) = "ROY")
+            Assert.Equal({"Royal Gala", "APL"}, {CStr(kept("VarietyDescription")), CStr(kept("ProduceCode"))})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MasterDataExportReportsAServiceThatDoesNotAnswer()
+        Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        probe.Start() : Dim port = CType(probe.LocalEndpoint, Net.IPEndPoint).Port : probe.Stop()
+        Registry.AppReg(_sysArgs).GardeLinWebService = $"http://127.0.0.1:{port}/GardeLinDataSync.svc"
+
+        Assert.NotNull(ExportMasterData("Variety"))
+    End Sub
+
+    <Fact>
+    Public Sub DispatchDataSyncSendsTheDespatch()
+        Using host As New StandIn()
+            Registry.AppReg(_sysArgs).GardeLinWebService = host.Url
+            Dim despatchId = DorleZaExamples.WebApi.ExampleDespatch(_sysArgs, _catalog.ExampleData, "PH1")
+            Dim despatch As New Despatch(_sysArgs)
+            despatch.OpenRecord(despatchId).ThrowIfError()
+            Dim result As IMethodResult
+            Using conn = _sysArgs.Db.CreateConnection()
+                conn.Open()
+                Dim tran = conn.BeginTransaction()
+                result = New DispatchDataSync().SyncData(_sysArgs, despatchId, tran, False)
+                tran.Commit()
+            End Using
+
+            Assert.True(result.Result = IMethodResult.MethodResultStatus.Successful, result.ErrorMessage)
+            Dim kept = host.Kept("datasync.xml", "Dispatch").Single()
+            Assert.Equal({despatch.DespatchRef, "FRESHCO", "PH1", "FRT1", "FRESHCO-DC"},
+                         {"DispatchNumber", "CustomerCode", "SiteCode", "CarrierCode", "DeliveryAddressCode"}.Select(Function(c) CStr(kept(c))).ToArray())
+        End Using
+    End Sub
+
+End Class

@@ -9,6 +9,10 @@ Imports Torvovia.Core
 Imports Torvovia.Interfaces
 Imports Xunit
 
+' The business objects keep the system arguments of the last application made (BaseBusinessClass.SysArgsCommon, the
+' session cache's settings), so test classes on catalogs of their own run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The GardeLin web API exports (stock on hand, a dispatch, pack summaries), each signing in with the key of the one
 ''' GardeLinApiConnection row of a new catalog and posting to the web API's stand-in (stubs/GardeLinWebApi); the data is

@@ -13,7 +13,7 @@ Imports Xunit
 ''' examples' settings and records (FreshPackKiwiExamples.UseFreshPackKiwi, examples/data).
 ''' </summary>
 Public Class FreshPackKiwiImportTests
-    Implements IClassFixture(Of FreshPackKiwiImportTests.Catalog)
+    Implements IClassFixture(Of FreshPackKiwiImportTests.Catalog), IDisposable
 
     ''' <summary>A new catalog with the DorleZa tables, installed once for the class.</summary>
     Public NotInheritable Class Catalog
@@ -40,6 +40,13 @@ Public Class FreshPackKiwiImportTests
     Public Sub New(ByVal catalog As Catalog)
         _catalog = catalog
         _sysArgs = catalog.App.SysArgs
+        ' The session cache would read the settings (PalletsCreatedInPackedStatus) of whichever catalog read them
+        ' first; it reads this catalog's, uncached, as a service's does, while a test runs.
+        DorleZa.BusinessObjects.Application.SessionCache.DisableCache(_sysArgs)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        DorleZa.BusinessObjects.Application.SessionCache.DisableCache(Nothing)
     End Sub
 
     Private Function Scalar(ByVal sql As String) As Object
@@ -51,6 +58,8 @@ Public Class FreshPackKiwiImportTests
         Using service As New Server("http://127.0.0.1:0")
             DorleZaExamples.FreshPackKiwiExamples.UseFreshPackKiwi(_sysArgs, _catalog.ExampleData, service.Url, "MKT1", "KP1")
             service.Keep(JArray.Parse(IO.File.ReadAllText(IO.Path.Combine(_catalog.ExampleData, "freshpack-kiwi-inventory.json"))))
+            ' The last import date is kept to the second: the records were posted in an earlier second than the import.
+            Threading.Thread.Sleep(1100)
 
             Dim result = New FreshPackKiwiPalletImport(_sysArgs).ImportPalletData()
 

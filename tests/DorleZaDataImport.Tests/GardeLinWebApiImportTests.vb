@@ -9,6 +9,10 @@ Imports Torvovia.Core
 Imports Torvovia.Interfaces
 Imports Xunit
 
+' The business objects keep the system arguments of the last application made (BaseBusinessClass.SysArgsCommon, the
+' session cache's settings), so test classes on catalogs of their own run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The GardeLin web API imports: the transfer requests sent to a site (WebApiInventoryImporter) and the dispatches a
 ''' sending site posted (WebApiDispatchJsonImporter), fetched from the web API's stand-in (stubs/GardeLinWebApi) as the

@@ -48,7 +48,12 @@ Public Module Program
         {"accounting-export", AddressOf ExportExamples.AccountingExport},
         {"bc-import", AddressOf Accounting.BusinessCentralImportCommand},
         {"bc-packaging-receipts", AddressOf Accounting.PackagingReceiptImportCommand},
-        {"alratra-upload", AddressOf Accounting.AlratraUploadCommand}
+        {"alratra-upload", AddressOf Accounting.AlratraUploadCommand},
+        {"freshpack-kiwi-import", AddressOf FreshPackKiwiExamples.FreshPackKiwiImport},
+        {"gardelin-sync-masterdata-export", AddressOf DataSyncExamples.MasterDataExport},
+        {"gardelin-sync-masterdata-fetch", AddressOf DataSyncExamples.MasterDataFetch},
+        {"gardelin-sync-dispatch", AddressOf DataSyncExamples.DispatchSync},
+        {"gardelin-sync-dispatch-address", AddressOf DataSyncExamples.DispatchAddress}
     }
 
     Public Function Main(ByVal args() As String) As Integer

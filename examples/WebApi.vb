@@ -231,7 +231,7 @@ Public Module WebApi
     ''' The facility of that code, made when missing, with a packer of that code (pallets and packs are numbered by the
     ''' facility's packer; packing codes, two digits, are unique: 20 and up here).
     ''' </summary>
-    Private Function ExampleFacility(ByVal sysArgs As ISystemArguments, ByVal code As String) As Facility
+    Friend Function ExampleFacility(ByVal sysArgs As ISystemArguments, ByVal code As String) As Facility
         Dim facility As New Facility(sysArgs)
         If facility.OpenRecordByFacilityCode(code).Result <> IMethodResult.MethodResultStatus.Success Then
             facility.AddNew()
@@ -288,10 +288,10 @@ Public Module WebApi
     End Function
 
     ''' <summary>
-    ''' A sale (order type 1) to master.sql's FRESHCO, market EU, exporter MKT1, shipped from the facility by FRT1 in a
-    ''' 40 ft reefer, of a new in-store pallet of the facility (ExampleStock) packed on a packrun (type Standard, packing
-    ''' attribute STD): its order, order line, despatch, despatch pallet and packs; the pallet made Despatched. Returns the
-    ''' despatch's id.
+    ''' A sale (order type 1) to master.sql's FRESHCO (delivery address GardeLin code FRESHCO-DC), market EU, exporter MKT1,
+    ''' shipped from the facility by FRT1 in a 40 ft reefer, of a new in-store pallet of the facility (ExampleStock) packed
+    ''' on a packrun (type Standard, packing attribute STD): its order, order line, despatch, despatch pallet and packs;
+    ''' the pallet made Despatched. Returns the despatch's id.
     ''' </summary>
     Public Function ExampleDespatch(ByVal sysArgs As ISystemArguments, ByVal dataFolder As String, ByVal facilityCode As String) As Integer
         Dim stamp As String = Now.ToString("MMddHHmmss")
@@ -304,6 +304,7 @@ Public Module WebApi
         Dim orderId = PackingLine.Insert(sysArgs, "Order", "CustomerID", CodeId(sysArgs, "Customer", "CustomerCode", "FRESHCO"), "OrderTypeID", 1, "OrderNumber", "SO" & stamp,
             "PONumber", "PO" & stamp, "FacilityId", facilityId, "MarketId", CodeId(sysArgs, "Market", "MarketCode", "EU"), "MarketerId", CodeId(sysArgs, "Marketer", "MarketerCode", "MKT1"))
         Dim addressId = CInt(sysArgs.Db.ExecuteScalar(sysArgs.Db.GetSqlStringCommand("SELECT MIN(a.EntityAddressId) FROM EntityAddress a INNER JOIN Customer c ON c.EntityID = a.EntityId WHERE c.CustomerCode = 'FRESHCO'")))
+        sysArgs.Db.ExecuteNonQuery(sysArgs.Db.GetSqlStringCommand($"UPDATE EntityAddress SET GardeLinCode = 'FRESHCO-DC' WHERE EntityAddressId = {addressId} AND GardeLinCode = ''"))
         Dim despatchId = PackingLine.Insert(sysArgs, "Despatch", "DespatchRef", "GD" & stamp, "DespatchDate", today, "OrderID", orderId, "EntityAddressID", addressId,
             "SourceFacilityId", facilityId, "LocalTransportCompanyID", CodeId(sysArgs, "TransportCompany", "TransportCompanyCode", "FRT1"),
             "ContainerTypeId", CodeId(sysArgs, "ContainerType", "ContainerTypeCode", "40RF"), "ContainerNumber", "MSKU" & stamp.Substring(3), "SealNumber", "S" & stamp,
@@ -379,7 +380,7 @@ Public Module WebApi
     End Sub
 
     ''' <summary>The id of the [dbo] row with that code (or description), the row made with only it when missing.</summary>
-    Private Function CodeId(ByVal sysArgs As ISystemArguments, ByVal table As String, ByVal codeColumn As String, ByVal code As String) As Integer
+    Friend Function CodeId(ByVal sysArgs As ISystemArguments, ByVal table As String, ByVal codeColumn As String, ByVal code As String) As Integer
         Using cmd = sysArgs.Db.GetSqlStringCommand($"SELECT MIN({table}Id) FROM [dbo].[{table}] WHERE {codeColumn} = @code")
             sysArgs.Db.AddInParameter(cmd, "code", DbType.String, code)
             Dim id = sysArgs.Db.ExecuteScalar(cmd)

@@ -235,7 +235,8 @@ Public Class DorleZaConstants
     ''' PayrollId_export that Process_PayrollExport handles.
     ''' PackIntoInventory, with which Pack.CreatePack makes the packs that WebApiInventoryImporter
     ''' imports, is NewPack; InventoryTransfer, with which the importer moves them onto their pallet
-    ''' (Pallet.MovePacksToPallet), is PalletisePack.
+    ''' (Pallet.MovePacksToPallet), is PalletisePack; so is CreateInventory, with which FreshPackKiwiPalletProcess moves
+    ''' the packs it imports onto their pallet.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -282,6 +283,8 @@ Public Class DorleZaConstants
         CreateIntercoDespatch = 137
         CreateInventory = 138
         CreateOrAmendPalletTemperature = PalletTemperatureChange
+        CreateInventory = PalletisePack
+        CreateOrAmendPalletTemperature = 139
         CreatePackaging = 140
         CreatePacks = NewPack
         CreatePallet = NewPallet

@@ -281,10 +281,8 @@ Public Class DorleZaConstants
         CreateCustomerDespatch = 135
         CreateEmptyBin = 136
         CreateIntercoDespatch = 137
-        CreateInventory = 138
         CreateOrAmendPalletTemperature = PalletTemperatureChange
         CreateInventory = PalletisePack
-        CreateOrAmendPalletTemperature = 139
         CreatePackaging = 140
         CreatePacks = NewPack
         CreatePallet = NewPallet

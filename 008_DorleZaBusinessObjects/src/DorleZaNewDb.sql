@@ -5501,3 +5501,17 @@ BEGIN
   FROM @Pallets
 END
 GO
+-- issue 18 / FetchPickerStats (the handhelds' picker stats, vw_PickerStats): the packs of each picker at each pick rate on the
+-- pallets of a receipt, counted a receipted date.
+CREATE VIEW [dbo].[vw_PickerStats] AS
+SELECT ir.[ReceiptedDate], pk.[FirstName] + ' ' + pk.[LastName] AS PickerName, COUNT(p.[PackID]) AS PackCount, pk.[PickerId],
+  pk.[PickerGroupId], pg.[PickerGroupCode], pk.[PickerCode], pr.[PickRateCode]
+FROM [dbo].[Pack] p
+  JOIN [dbo].[Picker] pk ON pk.[PickerId] = p.[PickerId]
+  JOIN [dbo].[PickRate] pr ON pr.[PickRateId] = p.[PickRateId]
+  JOIN [dbo].[Pallet] pa ON pa.[PalletId] = p.[PalletID]
+  JOIN [dbo].[InwardsReceipt] ir ON ir.[InwardsReceiptId] = pa.[InwardsReceiptId]
+  LEFT JOIN [dbo].[PickerGroup] pg ON pg.[PickerGroupId] = pk.[PickerGroupId]
+GROUP BY ir.[ReceiptedDate], pk.[FirstName], pk.[LastName], pk.[PickerId], pk.[PickerGroupId], pg.[PickerGroupCode], pk.[PickerCode],
+  pr.[PickRateCode];
+GO

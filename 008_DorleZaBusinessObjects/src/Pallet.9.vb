@@ -501,7 +501,8 @@ Partial Public Class Pallet
                     td.FullPalletNumber = CalculatePalletNumber(palletNumber, mdbtransaction)
                     td.LookupField = palletNumber
                     td.PalletTypeId = harvestEvent.PalletTypeId
-                    td.PalletStatusId = PalletStatus.PalletStatusIndex.Inbound
+                    ' Receipted: in store, as MovePacksToPallet below requires of the bin its packs go onto.
+                    td.PalletStatusId = PalletStatus.PalletStatusIndex.Instore
                     td.DespatchId = -1
                     td.InwardsReceiptId = receipt.ID
                     td.FacilityId = -1

@@ -173,6 +173,69 @@ Partial Public Class HostedServiceTests
     End Sub
 
     <Fact>
+    Public Sub AScannedBinCardMakesItsBinOnTheReceiptAndThePickersStatsCountItsPacks()
+        Dim args = _host.App.SysArgs
+        ' A grower's planting harvested into bins, whose cards 125000-125009 were printed by the facility's packer (code 12).
+        Dim grower As New Supplier(args) With {.SupplierCode = "G9", .DescriptionField = "Grower Nine"}
+        HostedServiceFixture.Succeeded(grower.SaveRecord())
+        Dim block As New SupplierModule(args) With {.SupplierId = CInt(grower.ID), .SupplierModuleCode = "M9", .SupplierModuleDescription = "Block nine"}
+        HostedServiceFixture.Succeeded(block.SaveRecord())
+        Dim planting As New Planting(args)
+        planting.AddNew()
+        planting.PlantingCode = "PL-G9"
+        planting.PlantedDate = Today.AddYears(-1)
+        planting.SupplierModuleId = CInt(block.ID)
+        HostedServiceFixture.Succeeded(planting.SaveRecord())
+        Dim job As PackJob = NewPackJob()
+        Dim bins As New PalletType(args) With {.PalletTypeCode = "BIN9", .PalletTypeDescription = "Field bin"}
+        HostedServiceFixture.Succeeded(bins.SaveRecord())
+        Dim harvest As New HarvestEvent(args) With {.HarvestEventDate = Today, .PlantingId = CInt(planting.ID), .ProductId = job.ProductId,
+            .PalletTypeId = CInt(bins.ID), .FacilityId = _host.FacilityId}
+        HostedServiceFixture.Succeeded(harvest.SaveRecord())
+        Dim site As New Facility(args)
+        HostedServiceFixture.Succeeded(site.OpenRecord(_host.FacilityId))
+        HostedServiceFixture.Succeeded(New BinCardPrintJob(args) With {.HarvestEventId = CInt(harvest.ID), .PackerId = site.PackerId,
+            .StartPalletNumber = 5000, .EndPalletNumber = 5009, .QuantityPrinted = 10, .PrintedDate = Today}.SaveRecord())
+        ' Two of its packs picked by Ann at rate A.
+        Dim crew As New PickerGroup(args) With {.PickerGroupCode = "CREW9", .PickerGroupDescription = "Crew nine"}
+        HostedServiceFixture.Succeeded(crew.SaveRecord())
+        Dim ann As New Picker(args) With {.PickerCode = "ANN", .FirstName = "Ann", .LastName = "Lee", .PayrollCode = "901", .PickerGroupId = CInt(crew.ID)}
+        HostedServiceFixture.Succeeded(ann.SaveRecord())
+        Dim rateA As New PickRate(args) With {.PickRateCode = "A", .PickRateDescription = "Rate A"}
+        HostedServiceFixture.Succeeded(rateA.SaveRecord())
+        Dim receiptId As Integer, receiptNumber As String = ""
+        Assert.Equal("", _host.Service.CreateNewReceipt(receiptId, CInt(grower.ID), Today, receiptNumber, _host.FacilityId, "", "", "", -1, -1, -1, Today, True))
+        Dim scannedPacks As New DataTable("Packs")
+        scannedPacks.Columns.Add("PackNumber", GetType(String))
+        scannedPacks.Columns.Add("PickerId", GetType(Integer))
+        scannedPacks.Rows.Add("FP9001", CInt(ann.ID))
+        scannedPacks.Rows.Add("FP9002", CInt(ann.ID))
+
+        Dim errMsg As String = "", requiresUnits As Boolean = True, units As Decimal = 2D, binDetail As DataTable = Nothing
+        Dim requiresWeight As Boolean, product As String = ""
+        Assert.True("True" = _host.Service.CreateReceiptedBinUnits(errMsg, requiresUnits, units, binDetail, requiresWeight, receiptId,
+            "125001", False, CInt(rateA.ID), scannedPacks, 0D, product, Nothing, "scanner1"), errMsg)
+        Assert.Equal("Apples 18kg", product)
+        Dim bin As New Pallet(args)
+        HostedServiceFixture.Succeeded(bin.OpenRecordByPalletNumber("125001"))
+        Assert.Equal(receiptId, bin.InwardsReceiptId)
+        Assert.Equal({"FP9001", "FP9002"}, bin.Packs.Select(Function(p) p.LookupField).OrderBy(Function(n) n))
+        ' The same card again, and a card of no print job, are refused.
+        Assert.Equal("False", _host.Service.CreateReceiptedBinUnits(errMsg, requiresUnits, units, binDetail, requiresWeight, receiptId,
+            "125001", False, CInt(rateA.ID), Nothing, 0D, product, Nothing, "scanner1"))
+        Assert.Equal("Error scanning bin card: record already exists.", errMsg)
+        Assert.Equal("False", _host.Service.CreateReceiptedBinUnits(errMsg, requiresUnits, units, binDetail, requiresWeight, receiptId,
+            "126001", False, CInt(rateA.ID), Nothing, 0D, product, Nothing, "scanner1"))
+        Assert.StartsWith("Error opening print job for bin card 126001:", errMsg)
+
+        ' Today's stats of Ann's crew: her two packs at rate A.
+        Dim stats As DataTable = _host.Service.FetchPickerStats(crew.ID.ToString())
+        Dim row As DataRow = Assert.Single(stats.AsEnumerable())
+        Assert.Equal(("Ann Lee", "ANN", "CREW9", "A", 2), (CStr(row("PickerName")), CStr(row("PickerCode")), CStr(row("PickerGroupCode")), CStr(row("PickRateCode")), CInt(row("PackCount"))))
+        Assert.Empty(_host.Service.FetchPickerStats("999999").Rows)
+    End Sub
+
+    <Fact>
     Public Sub ReworkOpensARunAddsAnInstorePackAndRefusesToWasteAnUnknownPack()
         Dim runId As Integer = _host.Service.CreateReworkRun()
         Dim run As New ReworkRun(_host.App.SysArgs)

@@ -222,6 +222,8 @@ Public Class DorleZaConstants
     ''' CreateOrAmendPalletTemperature and RemovePalletTemperatureValue (Pallet.CreatePalletTemperatures) are the
     ''' PalletTemperatureChange and PalletDespatchTemperature that Process sends to Process_ChangePalletTemperature,
     ''' which writes a pallet's temperature of a type, or removes it for the second (its [remove] flag).
+    ''' TipBin (Pallet.TipPalletsToPackrun) and Tip_Pallet, for which the bin tip handlers record the packrun on the bin,
+    ''' are TransType's BinTipped (4), whose time the packrun's tipped bins read.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -528,8 +530,8 @@ Public Class DorleZaConstants
         StockTakeAdjustmentPackaging = 376
         StockToDispatch = 377
         SupplyGrainger = 378
-        Tip_Pallet = 379
-        TipBin = 380
+        Tip_Pallet = BinTipped
+        TipBin = BinTipped
         Tipping = 381
         TipWholeBin = 382
         Transfer = 383

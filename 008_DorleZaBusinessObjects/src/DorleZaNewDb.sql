@@ -5515,3 +5515,29 @@ FROM [dbo].[Pack] p
 GROUP BY ir.[ReceiptedDate], pk.[FirstName], pk.[LastName], pk.[PickerId], pk.[PickerGroupId], pg.[PickerGroupCode], pk.[PickerCode],
   pr.[PickRateCode];
 GO
+-- issue 18 / GetBinsForTipping (BinTippingHelper.GetBinsForTipping, vw_PalletTipList): the packs of each pallet with their
+-- pallet's, product's, batch's and grower's fields; IsPalletFairTrade is the pack's flag, which the list replaces with its
+-- pallet's when fair trade is used.
+CREATE VIEW [dbo].[vw_PalletTipList] AS
+SELECT pa.PalletId, pa.PalletNumber, pa.AlternatePalletNumber, pk.PackNumber, pr.ProductCode, pr.ProductDescription, pa.FacilityId,
+  f.FacilityCode, f.FacilityDescription, pa.PalletTypeId AS PalletTypeID, pt.PalletTypeCode, pt.PalletTypeDescription, pr.InwardsProduct,
+  pa.PalletStatusId, pk.BatchId, b.BatchCode, j.PackrunID, sm.SupplierId AS SupplierID, pr.ProduceId AS ProduceID, pr.VarietyId AS VarietyID,
+  pk.Weight, v.VarietyDescription, hu.FillByWeight, pd.ProduceDescription, pk.HarvestDate, pk.PackedOnDate, pa.AllocatedPackrunId,
+  s.SupplierCode, ir.ReceiptedDate, hu.HandlingUnitCode, g.GradeCode, pa.MixedMaterial, pk.FairTrade, pk.FairTrade AS IsPalletFairTrade,
+  g.IsRegrade, pr.GradeId, pr.ProductSizeId, pr.HandlingUnitId, pa.InwardsReceiptId, pk.PlantingID, pl.SupplierModuleId, pl.GrowingMethodId
+FROM dbo.Pallet pa
+  JOIN dbo.Pack pk ON pk.PalletID = pa.PalletId
+  LEFT JOIN dbo.Product pr ON pr.ProductId = pk.ProductID
+  LEFT JOIN dbo.Facility f ON f.FacilityId = pa.FacilityId
+  LEFT JOIN dbo.PalletType pt ON pt.PalletTypeID = pa.PalletTypeId
+  LEFT JOIN dbo.Grade g ON g.GradeId = pr.GradeId
+  LEFT JOIN dbo.Variety v ON v.VarietyId = pr.VarietyId
+  LEFT JOIN dbo.Produce pd ON pd.ProduceId = pr.ProduceId
+  LEFT JOIN dbo.HandlingUnit hu ON hu.HandlingUnitId = pr.HandlingUnitId
+  LEFT JOIN dbo.Batch b ON b.BatchId = pk.BatchId
+  LEFT JOIN dbo.PackJob j ON j.PackJobID = pk.PackJobID
+  LEFT JOIN dbo.Planting pl ON pl.PlantingId = pk.PlantingID
+  LEFT JOIN dbo.SupplierModule sm ON sm.SupplierModuleId = pl.SupplierModuleId
+  LEFT JOIN dbo.Supplier s ON s.SupplierId = sm.SupplierId
+  LEFT JOIN dbo.InwardsReceipt ir ON ir.InwardsReceiptId = pa.InwardsReceiptId;
+GO

@@ -336,6 +336,61 @@ Partial Public Class HostedServiceTests
     End Sub
 
     <Fact>
+    Public Sub TippingListsAnInstoreBinTipsItOntoThePackrunAndListsItTipped()
+        Dim args = _host.App.SysArgs
+        ' An instore bin of a grower's inwards product in trays, two packs of the packrun's planting.
+        Dim grower As New Supplier(args) With {.SupplierCode = "G5", .DescriptionField = "Grower Five"}
+        HostedServiceFixture.Succeeded(grower.SaveRecord())
+        Dim block As New SupplierModule(args) With {.SupplierId = CInt(grower.ID), .SupplierModuleCode = "M5", .SupplierModuleDescription = "Block five"}
+        HostedServiceFixture.Succeeded(block.SaveRecord())
+        Dim planting As New Planting(args)
+        planting.AddNew()
+        planting.PlantingCode = "PL-G5"
+        planting.PlantedDate = Today.AddYears(-1)
+        planting.SupplierModuleId = CInt(block.ID)
+        HostedServiceFixture.Succeeded(planting.SaveRecord())
+        Dim trays As New HandlingUnit(args) With {.HandlingUnitCode = "TRAY5", .DescriptionField = "Tray"}
+        HostedServiceFixture.Succeeded(trays.SaveRecord())
+        Dim job As PackJob = NewPackJob(plantingId:=CInt(planting.ID))
+        Dim product As New Product(args)
+        HostedServiceFixture.Succeeded(product.OpenRecord(job.ProductId))
+        product.InwardsProduct = True
+        product.HandlingUnitId = CInt(trays.ID)
+        HostedServiceFixture.Succeeded(product.SaveRecord())
+        Dim bins As New PalletType(args) With {.PalletTypeCode = "BIN5", .PalletTypeDescription = "Field bin"}
+        HostedServiceFixture.Succeeded(bins.SaveRecord())
+        Dim allowMixed As Boolean, binId As Integer
+        Dim bin As String = _host.Service.CreateNewPallet(allowMixed, binId, "scale1", CInt(bins.ID), _host.FacilityId)
+        Dim errMsg As String = ""
+        For i As Integer = 1 To 2
+            HostedServiceFixture.Succeeded(New Pack(args) With {.PalletId = binId}.CreatePacks(job, errMsg, Nothing, PackStatus.PackStatusIndex.Instore))
+        Next
+        Dim pallet As New Pallet(args)
+        HostedServiceFixture.Succeeded(pallet.OpenRecord(binId))
+        pallet.PalletStatusId = PalletStatus.PalletStatusIndex.Instore
+        pallet.ProductId = job.ProductId
+        HostedServiceFixture.Succeeded(pallet.SaveRecord())
+
+        Dim isPrepackRetip As Boolean
+        Dim forTipping As DataTable = _host.Service.GetBinsForTipping(-1, _host.FacilityId, True, job.PackrunId, isPrepackRetip)
+        Assert.Equal({bin, bin}, forTipping.AsEnumerable().Where(Function(r) CInt(r("PalletId")) = binId).Select(Function(r) CStr(r("PalletNumber"))))
+        Assert.False(isPrepackRetip)
+
+        Assert.Equal("", _host.Service.TipBin(bin, job.PackrunId, 0D, False, "scale1"))
+        HostedServiceFixture.Succeeded(pallet.OpenRecord(binId))
+        Assert.Equal(PalletStatus.PalletStatusIndex.Tipped, CType(pallet.PalletStatusId, PalletStatus.PalletStatusIndex))
+        Assert.Equal(job.PackrunId, pallet.TippedPackrunId)
+        Assert.DoesNotContain(binId, _host.Service.GetBinsForTipping(-1, _host.FacilityId, True, job.PackrunId, isPrepackRetip).AsEnumerable().Select(Function(r) CInt(r("PalletId"))))
+        ' The packrun's tipped bins, compressed; the same bytes back mean the client's copy is current.
+        Dim bytes As Byte() = _host.Service.GetTippedBinsForPackrun(job.PackrunId, New Byte() {})
+        Dim tipped As DataRow = Assert.Single(Util.GetDataTableFromCompressedBytes(bytes).AsEnumerable())
+        Assert.Equal((bin, 2, "G5"), (CStr(tipped("Pallet Number")), CInt(tipped("PackCount")), CStr(tipped("SupplierCode"))))
+        Assert.False(IsDBNull(tipped("Tip Time")))
+        Assert.Null(_host.Service.GetTippedBinsForPackrun(job.PackrunId, bytes))
+        Assert.StartsWith($"Pallet {bin} is not in store.", _host.Service.TipBin(bin, job.PackrunId, 0D, False, "scale1"))
+    End Sub
+
+    <Fact>
     Public Sub TippingRefusesABinAlreadyTippedAndAnUnknownBin()
         Dim job As PackJob = NewPackJob()
         Dim allowMixed As Boolean, binId As Integer
@@ -352,8 +407,8 @@ Partial Public Class HostedServiceTests
         Assert.Equal("No packs on the selected pallet/bin(s) found for tipping", _host.Service.TipBin("NOBIN1", job.PackrunId, 0D, False, "scale1"))
     End Sub
 
-    ''' <summary>A pack job on a packrun of the facility, packing a product.</summary>
-    Private Function NewPackJob(Optional labelTypeId As Integer = -1) As PackJob
+    ''' <summary>A pack job on a packrun of the facility (of a planting, if given), packing a product.</summary>
+    Private Function NewPackJob(Optional labelTypeId As Integer = -1, Optional plantingId As Integer = -1) As PackJob
         Dim args = _host.App.SysArgs
         Dim group As New ProductGroup(args) With {.ProductGroupCode = $"G{Guid.NewGuid().ToString("N").Substring(0, 6)}", .DescriptionField = "Apples"}
         HostedServiceFixture.Succeeded(group.SaveRecord())
@@ -362,7 +417,7 @@ Partial Public Class HostedServiceTests
         HostedServiceFixture.Succeeded(product.SaveRecord())
         Dim payRun As New PaymentRun(args) With {.PaymentRunNumber = $"PR{product.ID}"}
         HostedServiceFixture.Succeeded(payRun.SaveRecord())
-        Dim run As New Packrun(args) With {.FacilityId = _host.FacilityId, .PaymentRunId = CInt(payRun.ID)}
+        Dim run As New Packrun(args) With {.FacilityId = _host.FacilityId, .PaymentRunId = CInt(payRun.ID), .PlantingId = plantingId}
         HostedServiceFixture.Succeeded(run.SaveRecord())
         Dim job As New PackJob(args) With {.PackrunId = CInt(run.ID), .ProductId = CInt(product.ID), .PackedOnDate = Today, .BestBeforeDate = Today.AddDays(30), .DisplayUntilDate = Today.AddDays(30), .LabelTypeId = labelTypeId}
         HostedServiceFixture.Succeeded(job.SaveRecord())

@@ -33,6 +33,31 @@ Partial Public Class HostedServiceTests
     End Sub
 
     <Fact>
+    Public Sub ScanningPacksOntoAPalletMovesThemAndRefusesAnUnknownPack()
+        Dim args = _host.App.SysArgs
+        ' Two instore packs of a pack job, on no pallet, and a new pallet.
+        Dim job As PackJob = NewPackJob()
+        Dim errMsg As String = "", first As Pack = Nothing, second As Pack = Nothing
+        HostedServiceFixture.Succeeded(New Pack(args).CreatePacks(job, errMsg, first, PackStatus.PackStatusIndex.Instore))
+        HostedServiceFixture.Succeeded(New Pack(args).CreatePacks(job, errMsg, second, PackStatus.PackStatusIndex.Instore))
+        Dim allowMixed As Boolean, palletId As Integer
+        Dim number As String = _host.Service.CreateNewPallet(allowMixed, palletId, "station1", -1, _host.FacilityId)
+
+        Dim palletPacks As DataTable = Nothing, failedRepalletisation As Boolean
+        Assert.True("True" = _host.Service.ScanPackToPallet(number, first.LookupField, allowMixed, errMsg, palletPacks, True, "station1", False, failedRepalletisation), errMsg)
+        Assert.True(_host.Service.ScanPacksToPallet(number, {second.LookupField}, allowMixed, errMsg, palletPacks, True, "station1", False, failedRepalletisation), errMsg)
+        Dim onPallet = New Pack(args).ListAsPacks(New Pack.FilterArguments With {.PalletId = palletId})
+        Assert.Equal({first.LookupField, second.LookupField}.OrderBy(Function(n) n), onPallet.Select(Function(p) p.LookupField).OrderBy(Function(n) n))
+        ' The answer lists the packs just scanned; the pallet's lines roll up its two packs.
+        Assert.Equal({second.LookupField}, palletPacks.AsEnumerable().Select(Function(r) CStr(r("PackNumber"))))
+        Dim lines = New PalletLine(args).ListAsPalletLinesByPalletId(palletId, Torvovia.Interfaces.Constants.EmptyDateValue)
+        Assert.Equal(2D, Assert.Single(lines).Quantity)
+
+        Assert.Equal("False", _host.Service.ScanPackToPallet(number, "NOPACK1", allowMixed, errMsg, palletPacks, True, "station1", False, failedRepalletisation))
+        Assert.NotEmpty(errMsg)
+    End Sub
+
+    <Fact>
     Public Sub PalletWeightIsSpreadOverThePacksLessTheTaresAndAnUnknownPalletRefused()
         Dim args = _host.App.SysArgs
         ' An instore pallet of an inwards product whose produce requires inwards weights, on a pallet type of tare 20, with two packs.

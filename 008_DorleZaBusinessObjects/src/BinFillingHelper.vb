@@ -61,7 +61,9 @@ Public Class BinFillingHelper
                 If mr.Result <> MethodResultStatus.Success Then Throw New Exception(mr.ErrorMessage)
 
                 Dim newPack As New Pack(mSysArgs, trans)
-                mr = newPack.CreatePacks(job, errMsg, newPack, PackStatus.PackStatusIndex.Packed, trans, packWeight:=packWeight)
+                ' Packed only where pallets are made packed, as CreateAndPalletisePacks makes its packs; MovePacksToPallet takes no
+                ' packed pack onto an instore bin.
+                mr = newPack.CreatePacks(job, errMsg, newPack, If(Application.SessionCache.PalletsCreatedInPackedStatus, PackStatus.PackStatusIndex.Packed, PackStatus.PackStatusIndex.Available), trans, packWeight:=packWeight)
                 If mr.Result <> MethodResultStatus.Success Then Throw New Exception(errMsg)
 
                 If Not New Pallet(mSysArgs, trans).MovePacksToPallet(palletNumber, New List(Of String) From {newPack.LookupField}, errMsg, trans) Then Throw New Exception(errMsg)

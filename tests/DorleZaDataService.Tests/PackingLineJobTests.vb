@@ -58,6 +58,25 @@ Partial Public Class HostedServiceTests
     End Sub
 
     <Fact>
+    Public Sub BinFillingAddsAWeighedPackToABinDeletesItAndRefusesAnUnknownBin()
+        Dim args = _host.App.SysArgs
+        Dim job As PackJob = NewPackJob()
+        Dim allowMixed As Boolean, binId As Integer
+        Dim bin As String = _host.Service.CreateNewPallet(allowMixed, binId, "filler1", -1, _host.FacilityId)
+
+        Dim errMsg As String = ""
+        Assert.True(_host.Service.AddPackToPallet(bin, CInt(job.ID), 12.5D, errMsg, "", False), errMsg)
+        Dim pack As Pack = Assert.Single(New Pack(args).ListAsPacks(New Pack.FilterArguments With {.PalletId = binId}))
+        Assert.Equal((CInt(job.ID), 12.5D), (pack.PackJobId, pack.Weight))
+        Assert.True(_host.Service.DeletePack(pack.LookupField, errMsg), errMsg)
+        Assert.Empty(New Pack(args).ListAsPacks(New Pack.FilterArguments With {.PalletId = binId}))
+
+        Assert.False(_host.Service.AddPackToPallet("NOBIN1", CInt(job.ID), 12.5D, errMsg, "", False))
+        Assert.NotEmpty(errMsg)
+        Assert.False(_host.Service.DeletePack("NOPACK1", errMsg))
+    End Sub
+
+    <Fact>
     Public Sub PalletWeightIsSpreadOverThePacksLessTheTaresAndAnUnknownPalletRefused()
         Dim args = _host.App.SysArgs
         ' An instore pallet of an inwards product whose produce requires inwards weights, on a pallet type of tare 20, with two packs.

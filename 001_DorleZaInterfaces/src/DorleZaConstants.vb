@@ -223,7 +223,9 @@ Public Class DorleZaConstants
     ''' PalletTemperatureChange and PalletDespatchTemperature that Process sends to Process_ChangePalletTemperature,
     ''' which writes a pallet's temperature of a type, or removes it for the second (its [remove] flag).
     ''' TipBin (Pallet.TipPalletsToPackrun) and Tip_Pallet, for which the bin tip handlers record the packrun on the bin,
-    ''' are TransType's BinTipped (4), whose time the packrun's tipped bins read.
+    ''' are TransType's BinTipped (4), whose time the packrun's tipped bins read. BulkPackReturnProduct, the tipped bins' packs
+    ''' (Pallet.TipPalletsToPackrun), is the PackUngrade that Process sends to the pack tip handlers (each pack's status, weight
+    ''' and pallet as given, the packrun queued).
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -251,7 +253,7 @@ Public Class DorleZaConstants
         BinTipped = 4
         BinTipReversal = 119
         BulkInsertTransactionRecords = 120
-        BulkPackReturnProduct = 121
+        BulkPackReturnProduct = PackUngrade
         BulkPalletDespatch = 122
         ChangeBinDetails = 123
         ChangeInternalPicker = 124

@@ -424,6 +424,8 @@ Partial Public Class HostedServiceTests
         HostedServiceFixture.Succeeded(pallet.OpenRecord(binId))
         Assert.Equal(PalletStatus.PalletStatusIndex.Tipped, CType(pallet.PalletStatusId, PalletStatus.PalletStatusIndex))
         Assert.Equal(job.PackrunId, pallet.TippedPackrunId)
+        Dim tippedPacks = New Pack(args).ListAsPacks(New Pack.FilterArguments With {.PalletId = binId})
+        Assert.Equal({CInt(PackStatus.PackStatusIndex.Tipped), CInt(PackStatus.PackStatusIndex.Tipped)}, tippedPacks.Select(Function(p) p.PackStatusId))
         Assert.DoesNotContain(binId, _host.Service.GetBinsForTipping(-1, _host.FacilityId, True, job.PackrunId, isPrepackRetip).AsEnumerable().Select(Function(r) CInt(r("PalletId"))))
         ' The packrun's tipped bins, compressed; the same bytes back mean the client's copy is current.
         Dim bytes As Byte() = _host.Service.GetTippedBinsForPackrun(job.PackrunId, New Byte() {})

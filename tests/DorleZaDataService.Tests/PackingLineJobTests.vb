@@ -280,7 +280,7 @@ Partial Public Class HostedServiceTests
     End Sub
 
     <Fact>
-    Public Sub ReworkOpensARunAddsAnInstorePackAndRefusesToWasteAnUnknownPack()
+    Public Sub ReworkOpensRunsAddsAnInstorePackAndPalletAndRefusesUnknownPacks()
         Dim runId As Integer = _host.Service.CreateReworkRun()
         Dim run As New ReworkRun(_host.App.SysArgs)
         HostedServiceFixture.Succeeded(run.OpenRecord(runId))
@@ -298,6 +298,23 @@ Partial Public Class HostedServiceTests
         Assert.ThrowsAny(Of ServiceModel.FaultException)(Sub() _host.Service.AddPackToReworkRun(pack.LookupField, runId))
         Assert.ThrowsAny(Of ServiceModel.FaultException)(Sub() _host.Service.AddPackToReworkRun("NOPACK1", runId))
         Assert.Single(New ReworkRunPack(_host.App.SysArgs).ListAsReworkRunPacksByReworkRunId(runId, Torvovia.Interfaces.Constants.EmptyDateValue))
+
+        ' An instore pallet's two packs join a second run; a pallet not in store is refused.
+        Dim secondRunId As Integer = _host.Service.CreateReworkRun()
+        Dim allowMixed As Boolean, palletId As Integer
+        Dim number As String = _host.Service.CreateNewPallet(allowMixed, palletId, "station1", -1, _host.FacilityId)
+        Dim job As PackJob = NewPackJob()
+        For i As Integer = 1 To 2
+            HostedServiceFixture.Succeeded(New Pack(_host.App.SysArgs) With {.PalletId = palletId}.CreatePacks(job, errMsg, Nothing, PackStatus.PackStatusIndex.Instore))
+        Next
+        Assert.True(_host.Service.AddPalletToReworkRun(number, secondRunId))
+        Dim palletPackIds = New Pack(_host.App.SysArgs).ListAsPacks(New Pack.FilterArguments With {.PalletId = palletId}).Select(Function(p) CInt(p.ID)).OrderBy(Function(i) i)
+        Assert.Equal(palletPackIds, New ReworkRunPack(_host.App.SysArgs).ListAsReworkRunPacksByReworkRunId(secondRunId, Torvovia.Interfaces.Constants.EmptyDateValue).Select(Function(p) p.PackId).OrderBy(Function(i) i))
+        Dim pallet As New Pallet(_host.App.SysArgs)
+        HostedServiceFixture.Succeeded(pallet.OpenRecord(palletId))
+        pallet.PalletStatusId = PalletStatus.PalletStatusIndex.Tipped
+        HostedServiceFixture.Succeeded(pallet.SaveRecord())
+        Assert.ThrowsAny(Of ServiceModel.FaultException)(Sub() _host.Service.AddPalletToReworkRun(number, secondRunId))
     End Sub
 
     <Fact>

@@ -72,11 +72,15 @@ Public Class DorleZaConstants
 #End Region
 
 #Region "OrderTypeIndex"
+    ''' <summary>
+    ''' Order types, stored as Order.OrderTypeID. Pallet_Sell, with which Pallet.DispatchPallets despatches a sale's
+    ''' pallets, is the sale order (OrderType.OrderTypeIndex.Sale, 1) that Order.CreateNewSaleOrder writes.
+    ''' </summary>
     Public Enum OrderTypeIndex
         Pack_Prod_Transfer = 6
         Pack_Sell = 7
         Pallet_Return = 8
-        Pallet_Sell = 9
+        Pallet_Sell = 1
         SupplierOrder = 10
     End Enum
 #End Region
@@ -226,6 +230,16 @@ Public Class DorleZaConstants
     ''' are TransType's BinTipped (4), whose time the packrun's tipped bins read. BulkPackReturnProduct, the tipped bins' packs
     ''' (Pallet.TipPalletsToPackrun), is the PackUngrade that Process sends to the pack tip handlers (each pack's status, weight
     ''' and pallet as given, the packrun queued).
+    ''' TT28_DespatchPallet and TT32_UndespatchPallet (Pallet.DespatchScannedPallet, the data service's DespatchPallet and
+    ''' UndespatchPallet) are DespatchPallet and UndespatchPallet, which DispatchPallets tells apart. DespatchPallet, whose
+    ''' handler Process_PalletDespatch despatches a pallet only for PalletDispatch and its packs only for BulkPalletDespatch
+    ''' (or DespatchLine), is PalletDespatch, and so is BulkPalletDespatch; UndespatchPallet is PalletDespatchPallet, which
+    ''' Process sends to the same handler, where any other type undespatches the pallet and its packs.
+    ''' PayrollExportPack (Pack.ExportPacksToPayroll, the payroll exports' packs marked exported) is the
+    ''' PayrollId_export that Process_PayrollExport handles.
+    ''' PackIntoInventory, with which Pack.CreatePack makes the packs that WebApiInventoryImporter
+    ''' imports, is NewPack; InventoryTransfer, with which the importer moves them onto their pallet
+    ''' (Pallet.MovePacksToPallet), is PalletisePack.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -254,7 +268,7 @@ Public Class DorleZaConstants
         BinTipReversal = 119
         BulkInsertTransactionRecords = 120
         BulkPackReturnProduct = PackUngrade
-        BulkPalletDespatch = 122
+        BulkPalletDespatch = PalletDespatch
         ChangeBinDetails = 123
         ChangeInternalPicker = 124
         ChangePalletOwner = 125
@@ -314,7 +328,7 @@ Public Class DorleZaConstants
         DespatchPackaging = 178
         DespatchPackToCustomer = 179
         DespatchPackToDamaged = 180
-        DespatchPallet = 181
+        DespatchPallet = PalletDespatch
         DESPATCHPALLETCASUAL = 182
         DESPATCHPALLETTRAY = 183
         DespatchReinstate = 184
@@ -335,7 +349,7 @@ Public Class DorleZaConstants
         IncreaseHandlingUnitSummary = 198
         InventoryAdjustment = 199
         InventoryCreation = 200
-        InventoryTransfer = 201
+        InventoryTransfer = PalletisePack
         InwardsLoad = 202
         InwardsPalletCreation = 203
         InwardsReceiptComplete = 204
@@ -391,7 +405,7 @@ Public Class DorleZaConstants
         PackDespatchCreation = 250
         PackDespatchDeletion = 251
         PackDowngrade = 252
-        PackIntoInventory = 253
+        PackIntoInventory = NewPack
         PackModify = 254
         PackPack = 255
         PackPackProductIssue = 256
@@ -465,7 +479,7 @@ Public Class DorleZaConstants
         PalletWriteOff = 43
         PartialPalletReturn = 314
         PartialReturn = 315
-        PayrollExportPack = 316
+        PayrollExportPack = PayrollId_export
         PayrollId_export = 317
         PickRate = 318
         PoolHandlingUnitStoreReworked = 319
@@ -544,13 +558,13 @@ Public Class DorleZaConstants
         TruckLoadCreation = 388
         TruckLoadDeletion = 389
         TT17_CreateBin = 17
-        TT28_DespatchPallet = 28
-        TT32_UndespatchPallet = 32
+        TT28_DespatchPallet = DespatchPallet
+        TT32_UndespatchPallet = UndespatchPallet
         TT49_CreateReworkBin = 49
         UnAllocatePallet = 390
         UnallocatePartPallet = 391
         UnallocateStock = 392
-        UndespatchPallet = 393
+        UndespatchPallet = PalletDespatchPallet
         UndespatchPartPallet = 394
         UndespatchRollUpPallet = 395
         UnLoadTruck = 396

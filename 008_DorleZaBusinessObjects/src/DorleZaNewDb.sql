@@ -5144,10 +5144,14 @@ FROM [dbo].[DespatchProductSummary] AS S INNER JOIN [dbo].[Product] AS P ON S.Pr
   LEFT OUTER JOIN [dbo].[Planting] AS PL ON B.PlantingId = PL.PlantingId
   LEFT OUTER JOIN [dbo].[SupplierModule] AS M ON PL.SupplierModuleId = M.SupplierModuleId
 GO
--- i25/sales invoicing: SalesInvoice.GetDespatchLines (SalesInvoiceCreator.UpdateExistingDespatchesForInvoicing) reads a despatch's lines.
+-- i25/sales invoicing: SalesInvoice.GetDespatchLines (SalesInvoiceCreator.UpdateExistingDespatchesForInvoicing) reads a despatch's lines:
+-- one row an order line and pallet line of its product on a pallet of the despatch (the packs of a batch it invoices, at the line's price).
 CREATE VIEW [dbo].[vw_DespatchLinesForUpdate] AS
-SELECT OrderLine.DespatchId AS DespatchID, OrderLine.ProductID AS ProductId, Product.FruitPerPack, Product.Weight, OrderLine.Quantity, OrderLine.OrderLineID
-FROM [dbo].[OrderLine] INNER JOIN [dbo].[Product] ON OrderLine.ProductID = Product.ProductId;
+SELECT OrderLine.DespatchId AS DespatchID, OrderLine.ProductID AS ProductId, Product.FruitPerPack, Product.Weight, OrderLine.Quantity, OrderLine.OrderLineID,
+  PalletLine.Quantity AS PackQuantity, OrderLine.PricePerUnit, PalletLine.BatchId
+FROM [dbo].[OrderLine] INNER JOIN [dbo].[Product] ON OrderLine.ProductID = Product.ProductId
+  INNER JOIN [dbo].[DespatchPallet] ON DespatchPallet.DespatchId = OrderLine.DespatchId
+  INNER JOIN [dbo].[PalletLine] ON PalletLine.PalletId = DespatchPallet.PalletId AND PalletLine.ProductId = OrderLine.ProductID;
 GO
 -- issue 24 / B2Be EDI upload (010 B2beEdiExport.ExportEdiFile reads vw_B2beEdiExport): a row per order line of a despatch
 -- and address of the despatching facility's entity (EntityAddressId, the vendor address the export picks by type);
@@ -5455,6 +5459,64 @@ FROM dbo.Pallet pa
   LEFT JOIN dbo.SupplierModule sm ON sm.SupplierModuleId = pl.SupplierModuleId
   LEFT JOIN dbo.Supplier s ON s.SupplierId = sm.SupplierId;
 GO
+-- i25/despatch costs (OperationalCostCalculator.RecalculateDespatchOperationalCostByDespatchIds): one row a pallet line of a
+-- pallet on a despatch, with its product's characteristics, packrun (its pack job's) and grower (its batch's planting's supplier,
+-- whose marketer it is); CountOfPacks and WeightOfPacks are the line's quantity and weight.
+CREATE VIEW [dbo].[vw_DespatchCostCalculation] AS
+SELECT PalletLine.PalletId, PalletLine.Quantity AS CountOfPacks, PalletLine.FairTrade, Product.GradeId, Product.BrandID, Product.ProduceId,
+  Product.HandlingUnitId, PalletLine.ProductId, Product.VarietyId, Product.ItemBrandId, Product.FruitLabelId, Product.PackTypeId,
+  Product.ProductGroupID, Product.ProductSizeId, Product.GrowingMethodId, Product.FruitPerPack, Product.TCE, PalletLine.Weight AS WeightOfPacks,
+  PalletLine.HarvestDate, PalletLine.PackDate AS PackedOnDate, PackJob.PackrunID, Supplier.MarketerId, SupplierModule.SupplierId,
+  Planting.SubVarietyId, DespatchPallet.DespatchId AS DespatchID
+FROM [dbo].[DespatchPallet]
+  INNER JOIN [dbo].[PalletLine] ON PalletLine.PalletId = DespatchPallet.PalletId
+  INNER JOIN [dbo].[Product] ON Product.ProductId = PalletLine.ProductId
+  LEFT JOIN [dbo].[PackJob] ON PackJob.PackJobID = PalletLine.PackJobId
+  LEFT JOIN [dbo].[Batch] ON Batch.BatchId = PalletLine.BatchId
+  LEFT JOIN [dbo].[Planting] ON Planting.PlantingId = Batch.PlantingId
+  LEFT JOIN [dbo].[SupplierModule] ON SupplierModule.SupplierModuleId = Planting.SupplierModuleId
+  LEFT JOIN [dbo].[Supplier] ON Supplier.SupplierId = SupplierModule.SupplierId;
+GO
+-- i25/packrun costs (OperationalCostCalculator.RecalculatePackrunOperationalCostsByPackrunIds): one row a pack, with its packrun
+-- (its pack job's) and the packrun its pallet was tipped into, its product's characteristics and grower (its planting's supplier,
+-- whose marketer it is); Expr1 and Expr2, which nothing reads, NULL.
+CREATE VIEW [dbo].[vw_PackrunCostCalculation] AS
+SELECT Pack.PackID, Pack.PalletID AS PalletId, Pack.ProductID AS ProductId, Product.GradeId, Product.BrandID, Product.ProduceId,
+  Product.HandlingUnitId, Product.GrowingMethodId, Product.PackTypeId, Product.VarietyId, Product.ProductSizeId, NULL AS Expr1,
+  Product.ItemBrandId, Product.ProductGroupID, Product.FruitLabelId, Pack.PackedOnDate, Pack.PackJobID, Pallet.TippedPackrunId, Pack.Weight,
+  Pack.HarvestDate, NULL AS Expr2, Product.FruitPerPack, Product.TCE, PackJob.PackrunID, SupplierModule.SupplierId, Supplier.MarketerId,
+  Planting.SubVarietyId
+FROM [dbo].[Pack]
+  INNER JOIN [dbo].[Product] ON Product.ProductId = Pack.ProductID
+  LEFT JOIN [dbo].[Pallet] ON Pallet.PalletId = Pack.PalletID
+  LEFT JOIN [dbo].[PackJob] ON PackJob.PackJobID = Pack.PackJobID
+  LEFT JOIN [dbo].[Planting] ON Planting.PlantingId = Pack.PlantingID
+  LEFT JOIN [dbo].[SupplierModule] ON SupplierModule.SupplierModuleId = Planting.SupplierModuleId
+  LEFT JOIN [dbo].[Supplier] ON Supplier.SupplierId = SupplierModule.SupplierId;
+GO
+-- i25/FOB costs (FobCalculator.ProcessBatch, FobCalculatorDataFetch.FetchNetSales): a pallet line's characteristics, which a
+-- sale-related cost's characteristics are matched against: its product's, its packrun (its pack job's) and tipped packrun
+-- (its pallet's), its grower (its batch's planting's supplier) and season, and the despatch its pallet is on with its order and customer.
+CREATE VIEW [dbo].[vw_PalletLineStoredCostCharacteristics] AS
+SELECT PalletLine.PalletLineId, PalletLine.PalletId, PalletLine.ProductId, Product.BrandID AS BrandId, Supplier.MarketerId, Product.GradeId,
+  Product.GrowingMethodId, Product.PackTypeId, Product.VarietyId, PalletLine.HarvestDate, PalletLine.PackDate AS PackedOnDate,
+  Product.ProductSizeId, Product.ProduceId, Product.ItemBrandId, Product.FruitLabelId, Product.HandlingUnitId, PackJob.PackrunID AS PackrunId,
+  Pallet.TippedPackrunId, SupplierModule.SupplierId, Product.ProductGroupID AS ProductGroupId, Planting.SeasonId, Planting.SubVarietyId,
+  Customer.CustomerGroupID, [Order].CustomerID, Despatch.DespatchDate, [Order].OrderDate, HandlingUnit.HandlingUnitTypeId
+FROM [dbo].[PalletLine]
+  INNER JOIN [dbo].[Product] ON Product.ProductId = PalletLine.ProductId
+  INNER JOIN [dbo].[Pallet] ON Pallet.PalletId = PalletLine.PalletId
+  LEFT JOIN [dbo].[HandlingUnit] ON HandlingUnit.HandlingUnitId = Product.HandlingUnitId
+  LEFT JOIN [dbo].[PackJob] ON PackJob.PackJobID = PalletLine.PackJobId
+  LEFT JOIN [dbo].[Batch] ON Batch.BatchId = PalletLine.BatchId
+  LEFT JOIN [dbo].[Planting] ON Planting.PlantingId = Batch.PlantingId
+  LEFT JOIN [dbo].[SupplierModule] ON SupplierModule.SupplierModuleId = Planting.SupplierModuleId
+  LEFT JOIN [dbo].[Supplier] ON Supplier.SupplierId = SupplierModule.SupplierId
+  LEFT JOIN [dbo].[DespatchPallet] ON DespatchPallet.PalletId = PalletLine.PalletId
+  LEFT JOIN [dbo].[Despatch] ON Despatch.DespatchID = DespatchPallet.DespatchId
+  LEFT JOIN [dbo].[Order] ON [Order].OrderID = Despatch.OrderID
+  LEFT JOIN [dbo].[Customer] ON Customer.CustomerID = [Order].CustomerID;
+GO
 -- the pallet roll-up (Pallet.RecalculatePalletLines, after packs move onto or off pallets: receipts, tipping, palletising,
 -- stock returns, reinstated packs): a pallet's lines are its packs that are neither deleted nor written off (write-offs have
 -- their own lines), one line a product, batch, pack job, QC lot, picker, pick rate, field pack quality, pack day, dates and
@@ -5501,6 +5563,435 @@ BEGIN
   FROM @Pallets
 END
 GO
+-- write-off pallet lines (Pallet.RecalculateWriteOffPalletLines after packs are written off or reinstated; the pallet stock
+-- data source of ReportDataFactory reads them beside PalletLine): a pallet's written-off packs that are not deleted, rolled up
+-- as sp_BulkUpdatePalletLines rolls up its other packs.
+CREATE TABLE [dbo].[WriteOffPalletLine] (
+  [WriteOffPalletLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PalletId] INT DEFAULT -1, [ProductId] INT DEFAULT -1,
+  [BatchId] INT DEFAULT -1, [PackJobId] INT DEFAULT -1, [PackrunQcLotId] INT DEFAULT -1,
+  [PickerId] INT DEFAULT -1, [PickRateId] INT DEFAULT -1, [FieldPackQualityId] INT DEFAULT -1,
+  [PackDate] DATETIME DEFAULT '20991231', [DisplayUntilDate] DATETIME DEFAULT '20991231',
+  [BestBeforeDate] DATETIME DEFAULT '20991231', [HarvestDate] DATETIME DEFAULT '20991231',
+  [Quantity] DECIMAL(18,4) DEFAULT 0.0, [Weight] DECIMAL(18,4) DEFAULT 0.0,
+  [CreatedDateTime] DATETIME DEFAULT GETDATE(), [FairTrade] BIT DEFAULT 0, [SupplierInwardsReceiptId] INT DEFAULT 0
+)
+GO
+CREATE PROCEDURE [dbo].[sp_UpdateWriteOffPalletLines] @PalletId INT AS
+BEGIN
+  DELETE FROM [dbo].[WriteOffPalletLine] WHERE [PalletId] = @PalletId
+  INSERT INTO [dbo].[WriteOffPalletLine] ([PalletId], [ProductId], [BatchId], [PackJobId], [PackrunQcLotId], [PickerId], [PickRateId],
+    [FieldPackQualityId], [PackDate], [DisplayUntilDate], [BestBeforeDate], [HarvestDate], [Quantity], [Weight], [FairTrade],
+    [SupplierInwardsReceiptId])
+  SELECT p.[PalletID], p.[ProductID], p.[BatchId], p.[PackJobID], p.[PackrunQcLotId], p.[PickerId], p.[PickRateId],
+    p.[FieldPackQualityId], CAST(p.[PackedOnDate] AS DATE), p.[DisplayUntilDate], p.[BestBeforeDate], p.[HarvestDate], COUNT(*),
+    SUM(p.[Weight]), p.[FairTrade], CASE WHEN pa.[InwardsReceiptId] > 0 THEN pa.[InwardsReceiptId] ELSE 0 END
+  FROM [dbo].[Pack] p
+    JOIN [dbo].[Pallet] pa ON pa.[PalletId] = p.[PalletID]
+  WHERE p.[PalletID] = @PalletId AND p.[DeletedDate] > GETDATE() AND p.[PackStatusID] = 6
+  GROUP BY p.[PalletID], p.[ProductID], p.[BatchId], p.[PackJobID], p.[PackrunQcLotId], p.[PickerId], p.[PickRateId],
+    p.[FieldPackQualityId], CAST(p.[PackedOnDate] AS DATE), p.[DisplayUntilDate], p.[BestBeforeDate], p.[HarvestDate], p.[FairTrade],
+    pa.[InwardsReceiptId]
+END
+GO
+-- issue 19 / despatch (the data service's GetDespatchDetails, GetDespatchDetailsLoose, DespatchPallet and UndespatchPallet:
+-- Despatch.GetPalletDetails): a despatch's packs with their pallet, product, despatched order line, order and grower
+CREATE VIEW [dbo].[vw_DespatchPackPalletSummary] AS
+SELECT DespatchPack.DespatchId, Pallet.PalletNumber AS Pallet, Pack.PackNumber AS Pack, Product.ProductCode AS Product, OrderLine.LineNumber,
+  PalletProduct.ProductCode AS PalletProduct, DespatchPack.PalletId, Pack.ProductID AS ProductId, DespatchPack.DispatchedOrderLineId AS OrderLineID,
+  OrderLine.PricePerUnit, Pack.BatchId, Pack.PackedOnDate, Pack.BestBeforeDate, Product.ProduceId, Product.FruitPerPack, Pack.Weight,
+  PalletType.PalletTypeDescription, Pack.PackID, OrderLine.OrderUnitTypeID, ISNULL(HandlingUnit.CountUnitsAtPalletLevel, 0) AS CountUnitsAtPalletLevel,
+  [Order].OrderTypeID, EntityAddress.GardeLinCode, PalletType.IsBinPalletType AS IsBin, Despatch.DespatchRef, Pallet.AlternatePalletNumber,
+  Planting.PlantingCode, SupplierModule.SupplierId, SupplierModule.SupplierModuleCode, Supplier.SupplierCode, Supplier.SupplierDescription,
+  SupplierModule.SupplierModuleDescription
+FROM [dbo].[DespatchPack]
+  INNER JOIN [dbo].[Despatch] ON DespatchPack.DespatchId = Despatch.DespatchID
+  INNER JOIN [dbo].[Pack] ON DespatchPack.PackId = Pack.PackID
+  INNER JOIN [dbo].[Pallet] ON DespatchPack.PalletId = Pallet.PalletId
+  LEFT JOIN [dbo].[Product] ON Pack.ProductID = Product.ProductId
+  LEFT JOIN [dbo].[Product] AS PalletProduct ON Pallet.ProductId = PalletProduct.ProductId
+  LEFT JOIN [dbo].[HandlingUnit] ON Product.HandlingUnitId = HandlingUnit.HandlingUnitId
+  LEFT JOIN [dbo].[PalletType] ON Pallet.PalletTypeId = PalletType.PalletTypeID
+  LEFT JOIN [dbo].[OrderLine] ON DespatchPack.DispatchedOrderLineId = OrderLine.OrderLineID
+  LEFT JOIN [dbo].[Order] ON Despatch.OrderID = [Order].OrderID
+  LEFT JOIN [dbo].[EntityAddress] ON Despatch.EntityAddressID = EntityAddress.EntityAddressId
+  LEFT JOIN [dbo].[Planting] ON Pack.PlantingID = Planting.PlantingId
+  LEFT JOIN [dbo].[SupplierModule] ON Planting.SupplierModuleId = SupplierModule.SupplierModuleId
+  LEFT JOIN [dbo].[Supplier] ON SupplierModule.SupplierId = Supplier.SupplierId;
+GO
+-- issue 20 / payroll export (010 PayrollExportFactory, MontageExport): a picker's field packs (buckets), one row a pack with
+-- its picker (payroll code, picker group), pick rate (its payroll code), field pack quality (its export code, the bad
+-- bucket flag), the planting's orchard and variety; ScanTime is when the pack was recorded.
+CREATE VIEW [dbo].[vw_MontagePayrollExport] AS
+SELECT pk.[PackID], pk.[PackNumber] AS [FieldPackNumber], fq.[ExportCode] AS [BadFieldPack], pr.[PayrollCode] AS [PickRate],
+  pk.[PayrollExported], pk.[Weight], pi.[PayrollCode], sm.[SupplierModuleCode], pk.[HarvestDate], pk.[CreatedDateTime] AS [ScanTime],
+  pk.[PackStatusID], pi.[PickerGroupId], pg.[PickerGroupCode], v.[VarietyCode], v.[VarietyDescription]
+FROM [dbo].[Pack] pk
+  INNER JOIN [dbo].[Picker] pi ON pi.[PickerId] = pk.[PickerId]
+  LEFT JOIN [dbo].[PickerGroup] pg ON pg.[PickerGroupId] = pi.[PickerGroupId]
+  LEFT JOIN [dbo].[PickRate] pr ON pr.[PickRateId] = pk.[PickRateId]
+  LEFT JOIN [dbo].[FieldPackQuality] fq ON fq.[FieldPackQualityId] = pk.[FieldPackQualityId]
+  LEFT JOIN [dbo].[Planting] pl ON pl.[PlantingId] = pk.[PlantingID]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = pl.[SupplierModuleId]
+  LEFT JOIN [dbo].[Variety] v ON v.[VarietyId] = pl.[VarietyId];
+GO
+-- issue 20 / payroll export (010 PayrollExportFactory, ZambionExport): a picker's field packs, one row a pack: the staff
+-- number is the picker's payroll code, the payment name the pick rate's payroll code, the grower the planting's supplier.
+-- No table holds an account code, pay slip text or a pay rate for a pick rate: NULL (a NULL Rate fails the export's Amount).
+CREATE VIEW [dbo].[vw_ZambionPayrollExport] AS
+SELECT pi.[PayrollCode] AS [Staff Number], pr.[PayrollCode] AS [Payment Name], CAST(NULL AS NVARCHAR(50)) AS [Account code],
+  CAST(NULL AS NVARCHAR(100)) AS [Pay slip additional text], pk.[PackID], CAST(NULL AS DECIMAL(18,4)) AS [Rate],
+  pk.[CreatedDateTime], pk.[PackStatusID], pk.[PackNumber] AS [FieldPackNumber], pi.[PickerGroupId], pg.[PickerGroupCode],
+  s.[SupplierCode] AS [Supplier Code], s.[SupplierDescription] AS [Supplier Description]
+FROM [dbo].[Pack] pk
+  INNER JOIN [dbo].[Picker] pi ON pi.[PickerId] = pk.[PickerId]
+  LEFT JOIN [dbo].[PickerGroup] pg ON pg.[PickerGroupId] = pi.[PickerGroupId]
+  LEFT JOIN [dbo].[PickRate] pr ON pr.[PickRateId] = pk.[PickRateId]
+  LEFT JOIN [dbo].[Planting] pl ON pl.[PlantingId] = pk.[PlantingID]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = pl.[SupplierModuleId]
+  LEFT JOIN [dbo].[Supplier] s ON s.[SupplierId] = sm.[SupplierId];
+GO
+-- issue 20 / despatch EDI export (010 DespatchEdiExportFactory, SmartFreshEdiExport): a despatch's packs, one row a pallet,
+-- product and packrun with the count of its packs; ship to is the order's customer, the grower the planting's supplier.
+-- No table holds a lid type, packing treatment or country clearance: NULL.
+CREATE VIEW [dbo].[vw_SfEdiExport] AS
+SELECT d.[DespatchID], c.[CustomerCode] AS [Ship to], d.[DespatchRef] AS [Despatch Ref], d.[EstimatedArrivalDate] AS [Arrival Date],
+  prn.[PackrunCode] AS [Pack run], MIN(pk.[HarvestDate]) AS [Harvest Date], MIN(pk.[PackedOnDate]) AS [Pack Date],
+  s.[SupplierCode] AS [Grower Code], pa.[PalletNumber] AS [Pallet #], pt.[PackTypeCode] AS [Pack Type], ps.[ProductSizeCode] AS [Size],
+  cpd.[CustomerProductNumber] AS [Product Number], COUNT(pk.[PackID]) AS [Qty], CAST(NULL AS NVARCHAR(50)) AS [Lid Type],
+  CAST(NULL AS NVARCHAR(50)) AS [Packing Treatment], CAST(NULL AS NVARCHAR(50)) AS [Country Clearance], v.[VarietyCode] AS [Variety Code],
+  d.[DespatchDate] AS [Ship Date]
+FROM [dbo].[DespatchPack] dp
+  INNER JOIN [dbo].[Despatch] d ON d.[DespatchID] = dp.[DespatchId]
+  INNER JOIN [dbo].[Pack] pk ON pk.[PackID] = dp.[PackId]
+  INNER JOIN [dbo].[Pallet] pa ON pa.[PalletId] = dp.[PalletId]
+  INNER JOIN [dbo].[Product] p ON p.[ProductId] = pk.[ProductID]
+  LEFT JOIN [dbo].[PackType] pt ON pt.[PackTypeId] = p.[PackTypeId]
+  LEFT JOIN [dbo].[ProductSize] ps ON ps.[ProductSizeId] = p.[ProductSizeId]
+  LEFT JOIN [dbo].[Variety] v ON v.[VarietyId] = p.[VarietyId]
+  LEFT JOIN [dbo].[PackJob] j ON j.[PackJobID] = pk.[PackJobID]
+  LEFT JOIN [dbo].[Packrun] prn ON prn.[PackrunId] = j.[PackrunID]
+  LEFT JOIN [dbo].[Planting] pl ON pl.[PlantingId] = pk.[PlantingID]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = pl.[SupplierModuleId]
+  LEFT JOIN [dbo].[Supplier] s ON s.[SupplierId] = sm.[SupplierId]
+  LEFT JOIN [dbo].[Order] o ON o.[OrderID] = d.[OrderID]
+  LEFT JOIN [dbo].[Customer] c ON c.[CustomerID] = o.[CustomerID]
+  LEFT JOIN [dbo].[CustomerGroupProductDefinition] cpd ON cpd.[CustomerGroupId] = c.[CustomerGroupID] AND cpd.[ProductId] = p.[ProductId]
+GROUP BY d.[DespatchID], c.[CustomerCode], d.[DespatchRef], d.[EstimatedArrivalDate], prn.[PackrunCode], s.[SupplierCode],
+  pa.[PalletNumber], pt.[PackTypeCode], ps.[ProductSizeCode], cpd.[CustomerProductNumber], v.[VarietyCode], d.[DespatchDate];
+GO
+-- issue 20 / accounting export (010 IAccountingExport, XeroExport): the lines of payment invoices (buyer-created tax
+-- invoices, TypeId 5) by the invoice's Id: its invoice lines as sales (IsSale 1, the rate the unit price) and its cost lines
+-- as costs (IsSale 0, with their cost type's accounting description, code, tax type and charge method); the contact is the
+-- grower's entity. Invoice lines carry no accounting fields (the export takes the sales account from the settings): NULL.
+CREATE VIEW [dbo].[vw_InvoiceLinesExportBcti] AS
+SELECT pi.[PaymentInvoiceId] AS [Id], pi.[InvoiceNumber], pi.[InvoiceDate], p.[ProductCode], p.[ProductDescription], pil.[Quantity],
+  pil.[Rate] AS [UnitPrice], e.[GSTApplicable] AS [GstApplicable], pil.[Total] AS [Amount], s.[SupplierCode] AS [Code],
+  CAST(0 AS BIT) AS [Selected], 5 AS [TypeId], 'Buyer Created Tax Invoice' AS [Type], CAST(NULL AS NVARCHAR(50)) AS [Reference],
+  s.[DebtorId], dt.[DebtorCode] AS [Debtor], s.[SupplierId], s.[SupplierDescription] AS [Supplier], -1 AS [CustomerId],
+  'N/A' AS [Customer], pi.[Exported], CAST(NULL AS DECIMAL(18,4)) AS [GstAmount], p.[GSTApplicable] AS [GstApplicableProduct],
+  CAST(NULL AS NVARCHAR(50)) AS [AccountingDescription], CAST(NULL AS NVARCHAR(20)) AS [AccountingCode],
+  CAST(NULL AS NVARCHAR(50)) AS [AccountingTaxType], CAST(1 AS BIT) AS [IsSale], e.[EntityName], -1 AS [ChargeMethodId]
+FROM [dbo].[PaymentInvoiceLine] pil
+  INNER JOIN [dbo].[PaymentInvoice] pi ON pi.[PaymentInvoiceId] = pil.[PaymentInvoiceId]
+  INNER JOIN [dbo].[Supplier] s ON s.[SupplierId] = pi.[SupplierId]
+  LEFT JOIN [dbo].[Entity] e ON e.[EntityId] = s.[EntityId]
+  LEFT JOIN [dbo].[Debtor] dt ON dt.[DebtorId] = s.[DebtorId]
+  LEFT JOIN [dbo].[Product] p ON p.[ProductId] = pil.[ProductId]
+WHERE pil.[DeletedDate] = '20991231'
+UNION ALL
+SELECT pi.[PaymentInvoiceId], pi.[InvoiceNumber], pi.[InvoiceDate], p.[ProductCode], p.[ProductDescription], pcl.[Quantity],
+  pcl.[Rate], pcl.[GstApplicable], pcl.[Total], s.[SupplierCode], CAST(0 AS BIT), 5, 'Buyer Created Tax Invoice', NULL,
+  s.[DebtorId], dt.[DebtorCode], s.[SupplierId], s.[SupplierDescription], -1, 'N/A', pi.[Exported], NULL, p.[GSTApplicable],
+  ct.[AccountingDescription], ct.[AccountingCode], ct.[AccountingTaxType], CAST(0 AS BIT), e.[EntityName], ct.[ChargeMethodId]
+FROM [dbo].[PaymentInvoiceCostLine] pcl
+  INNER JOIN [dbo].[PaymentInvoice] pi ON pi.[PaymentInvoiceId] = pcl.[PaymentInvoiceId]
+  INNER JOIN [dbo].[Supplier] s ON s.[SupplierId] = pi.[SupplierId]
+  LEFT JOIN [dbo].[Entity] e ON e.[EntityId] = s.[EntityId]
+  LEFT JOIN [dbo].[Debtor] dt ON dt.[DebtorId] = s.[DebtorId]
+  LEFT JOIN [dbo].[Product] p ON p.[ProductId] = pcl.[ProductId]
+  LEFT JOIN [dbo].[CostType] ct ON ct.[CostTypeId] = pcl.[CostTypeId]
+WHERE pcl.[DeletedDate] = '20991231';
+GO
+-- issue 20 / packout report (016 CombinedPackoutReportFactory, RunPackoutReportBRADANORCombined): what a packrun packed, one
+-- row a packrun and product with its packs' count, weight and TCEs and the run's totals; grade, size, handling unit,
+-- product group, variety and produce of the product; batch, planting, orchard, grower and season of the packrun.
+-- No table holds a packout figure or a grower's mailing address lines: NULL.
+CREATE VIEW [dbo].[vw_RunPackoutSummaryReport] AS
+SELECT prn.[PackrunId], prn.[StartDateTime], prn.[EndDateTime], t.[TotalPackedQuantity], t.[TotalPackedWeight], t.[TotalTCEs],
+  prn.[PackrunCode], prt.[PackrunTypeDescription], f.[FacilityCode], f.[FacilityDescription], g.[GradeId], g.[GradeCode],
+  g.[GradeDescription], h.[HandlingUnitCode], h.[HandlingUnitDescription], ps.[ProductSizeCode], ps.[ProductSizeDescription],
+  SUM(pk.[Weight]) AS [PackedWeight], COUNT(pk.[PackID]) AS [PackedQuantity],
+  CAST(NULL AS DECIMAL(18,4)) AS [Packout],
+  pl.[PlantingCode], b.[BatchCode], sm.[SupplierModuleCode], s.[SupplierCode], s.[SupplierDescription], p.[FruitPerPack],
+  g.[Marketable], g.[IsRegrade], ps.[MMCount], ps.[MMCountMax], ps.[MMCountMin], g.[IncludeInSizeProfile], v.[VarietyDescription],
+  pd.[ProduceDescription], prn.[PackrunTypeID], pct.[PackrunChargeTypeDescription], prn.[PackrunChargeTypeId],
+  CAST(NULL AS NVARCHAR(100)) AS [MailingAddress1], CAST(NULL AS NVARCHAR(100)) AS [MailingAddress2], g.[IsWaste], e.[EntityName],
+  g.[Tag], pg.[ProductGroupCode], pg.[ProductGroupDescription], prn.[Inweight], prn.[TippedQuantity],
+  COUNT(pk.[PackID]) * p.[TCE] AS [TCEs], p.[TCE] AS [ProductTCEs], p.[ProductCode], p.[ProductDescription], prn.[HarvestDate],
+  prn.[Comments], prn.[PlantingId], h.[FillByWeight], pl.[SeasonId], g.[ReportingCode], p.[HandlingUnitId], s.[SupplierId],
+  prn.[PackoutReportComments], ht.[HandlingUnitTypeCode], ht.[HandlingUnitTypeDescription]
+FROM [dbo].[Pack] pk
+  INNER JOIN [dbo].[PackJob] j ON j.[PackJobID] = pk.[PackJobID]
+  INNER JOIN [dbo].[Packrun] prn ON prn.[PackrunId] = j.[PackrunID]
+  INNER JOIN [dbo].[Product] p ON p.[ProductId] = pk.[ProductID]
+  INNER JOIN (SELECT j2.[PackrunID], COUNT(pk2.[PackID]) AS [TotalPackedQuantity], SUM(pk2.[Weight]) AS [TotalPackedWeight],
+      SUM(p2.[TCE]) AS [TotalTCEs]
+    FROM [dbo].[Pack] pk2 INNER JOIN [dbo].[PackJob] j2 ON j2.[PackJobID] = pk2.[PackJobID]
+      INNER JOIN [dbo].[Product] p2 ON p2.[ProductId] = pk2.[ProductID]
+    WHERE pk2.[PackStatusID] <> 4
+    GROUP BY j2.[PackrunID]) t ON t.[PackrunID] = prn.[PackrunId]
+  LEFT JOIN [dbo].[PackrunType] prt ON prt.[PackrunTypeID] = prn.[PackrunTypeID]
+  LEFT JOIN [dbo].[PackrunChargeType] pct ON pct.[PackrunChargeTypeId] = prn.[PackrunChargeTypeId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = prn.[FacilityId]
+  LEFT JOIN [dbo].[Grade] g ON g.[GradeId] = p.[GradeId]
+  LEFT JOIN [dbo].[ProductSize] ps ON ps.[ProductSizeId] = p.[ProductSizeId]
+  LEFT JOIN [dbo].[HandlingUnit] h ON h.[HandlingUnitId] = p.[HandlingUnitId]
+  LEFT JOIN [dbo].[HandlingUnitType] ht ON ht.[HandlingUnitTypeId] = h.[HandlingUnitTypeId]
+  LEFT JOIN [dbo].[ProductGroup] pg ON pg.[ProductGroupID] = p.[ProductGroupID]
+  LEFT JOIN [dbo].[Variety] v ON v.[VarietyId] = p.[VarietyId]
+  LEFT JOIN [dbo].[Produce] pd ON pd.[ProduceId] = p.[ProduceId]
+  LEFT JOIN [dbo].[Batch] b ON b.[BatchId] = prn.[BatchId]
+  LEFT JOIN [dbo].[Planting] pl ON pl.[PlantingId] = prn.[PlantingId]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = pl.[SupplierModuleId]
+  LEFT JOIN [dbo].[Supplier] s ON s.[SupplierId] = sm.[SupplierId]
+  LEFT JOIN [dbo].[Entity] e ON e.[EntityId] = s.[EntityId]
+WHERE pk.[PackStatusID] <> 4
+GROUP BY prn.[PackrunId], prn.[StartDateTime], prn.[EndDateTime], t.[TotalPackedQuantity], t.[TotalPackedWeight], t.[TotalTCEs],
+  prn.[PackrunCode], prt.[PackrunTypeDescription], f.[FacilityCode], f.[FacilityDescription], g.[GradeId], g.[GradeCode],
+  g.[GradeDescription], h.[HandlingUnitCode], h.[HandlingUnitDescription], ps.[ProductSizeCode], ps.[ProductSizeDescription],
+  pl.[PlantingCode], b.[BatchCode], sm.[SupplierModuleCode], s.[SupplierCode], s.[SupplierDescription], p.[FruitPerPack],
+  g.[Marketable], g.[IsRegrade], ps.[MMCount], ps.[MMCountMax], ps.[MMCountMin], g.[IncludeInSizeProfile], v.[VarietyDescription],
+  pd.[ProduceDescription], prn.[PackrunTypeID], pct.[PackrunChargeTypeDescription], prn.[PackrunChargeTypeId], g.[IsWaste],
+  e.[EntityName], g.[Tag], pg.[ProductGroupCode], pg.[ProductGroupDescription], prn.[Inweight], prn.[TippedQuantity], p.[TCE],
+  p.[ProductCode], p.[ProductDescription], prn.[HarvestDate], prn.[Comments], prn.[PlantingId], h.[FillByWeight], pl.[SeasonId],
+  g.[ReportingCode], p.[HandlingUnitId], s.[SupplierId], prn.[PackoutReportComments], ht.[HandlingUnitTypeCode],
+  ht.[HandlingUnitTypeDescription];
+GO
+-- issue 20 / packout report (016 CombinedPackoutReportFactory, the reports' tipped totals; Packrun.GetTippedProductData): the
+-- pallets tipped into a packrun, one row a packrun and product with the count of pallets (Units), their packs and the
+-- packs' weight; Bins counts the pallets of a bin pallet type, Crates the packs on pallets of another type.
+CREATE VIEW [dbo].[vw_RunPackoutTipped] AS
+SELECT prn.[PackrunId], prn.[StartDateTime], prn.[EndDateTime], f.[FacilityCode], f.[FacilityDescription], prt.[PackrunTypeDescription],
+  pd.[RequiresInwardsWeights], COUNT(DISTINCT pa.[PalletId]) AS [Units],
+  COUNT(DISTINCT CASE WHEN plt.[IsBinPalletType] = 1 THEN pa.[PalletId] END) AS [Bins],
+  SUM(CASE WHEN plt.[IsBinPalletType] = 1 THEN 0 ELSE 1 END) AS [Crates], COUNT(pk.[PackID]) AS [PackCount],
+  SUM(pk.[Weight]) AS [TippedWeight], p.[ProductCode], p.[ProductDescription], h.[HandlingUnitDescription]
+FROM [dbo].[Pallet] pa
+  INNER JOIN [dbo].[Packrun] prn ON prn.[PackrunId] = pa.[TippedPackrunId]
+  INNER JOIN [dbo].[Pack] pk ON pk.[PalletID] = pa.[PalletId]
+  LEFT JOIN [dbo].[PalletType] plt ON plt.[PalletTypeID] = pa.[PalletTypeId]
+  LEFT JOIN [dbo].[Product] p ON p.[ProductId] = pk.[ProductID]
+  LEFT JOIN [dbo].[HandlingUnit] h ON h.[HandlingUnitId] = p.[HandlingUnitId]
+  LEFT JOIN [dbo].[Produce] pd ON pd.[ProduceId] = p.[ProduceId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = prn.[FacilityId]
+  LEFT JOIN [dbo].[PackrunType] prt ON prt.[PackrunTypeID] = prn.[PackrunTypeID]
+GROUP BY prn.[PackrunId], prn.[StartDateTime], prn.[EndDateTime], f.[FacilityCode], f.[FacilityDescription], prt.[PackrunTypeDescription],
+  pd.[RequiresInwardsWeights], p.[ProductCode], p.[ProductDescription], h.[HandlingUnitDescription];
+GO
+-- issue 20 / packout report (016 CombinedPackoutReportFactory: PackoutBinSummary, the bin summary under the report): the
+-- pallets tipped into a packrun, one row a pallet with its product, its packs' count and weight, bins and crates as in
+-- vw_RunPackoutTipped, and its inwards receipt ('N/A' without one, as the summary reads it).
+CREATE VIEW [dbo].[vw_RunPackoutTippedByPallet] AS
+SELECT prn.[PackrunId], prn.[StartDateTime], prn.[EndDateTime], f.[FacilityCode], f.[FacilityDescription], prt.[PackrunTypeDescription],
+  pd.[RequiresInwardsWeights], 1 AS [Units], CASE WHEN plt.[IsBinPalletType] = 1 THEN 1 ELSE 0 END AS [Bins],
+  CASE WHEN plt.[IsBinPalletType] = 1 THEN 0 ELSE COUNT(pk.[PackID]) END AS [Crates], SUM(pk.[Weight]) AS [TippedWeight],
+  p.[ProductCode], p.[ProductDescription], pa.[PalletNumber], ps.[ProductSizeDescription], h.[HandlingUnitDescription],
+  ISNULL(ir.[InwardsReceiptNumber], 'N/A') AS [InwardsReceiptNumber], ir.[ExternalLoadNumber], COUNT(pk.[PackID]) AS [PackCount],
+  p.[ProduceId]
+FROM [dbo].[Pallet] pa
+  INNER JOIN [dbo].[Packrun] prn ON prn.[PackrunId] = pa.[TippedPackrunId]
+  INNER JOIN [dbo].[Pack] pk ON pk.[PalletID] = pa.[PalletId]
+  LEFT JOIN [dbo].[PalletType] plt ON plt.[PalletTypeID] = pa.[PalletTypeId]
+  LEFT JOIN [dbo].[Product] p ON p.[ProductId] = pa.[ProductId]
+  LEFT JOIN [dbo].[ProductSize] ps ON ps.[ProductSizeId] = p.[ProductSizeId]
+  LEFT JOIN [dbo].[HandlingUnit] h ON h.[HandlingUnitId] = p.[HandlingUnitId]
+  LEFT JOIN [dbo].[Produce] pd ON pd.[ProduceId] = p.[ProduceId]
+  LEFT JOIN [dbo].[InwardsReceipt] ir ON ir.[InwardsReceiptId] = pa.[InwardsReceiptId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = prn.[FacilityId]
+  LEFT JOIN [dbo].[PackrunType] prt ON prt.[PackrunTypeID] = prn.[PackrunTypeID]
+GROUP BY prn.[PackrunId], prn.[StartDateTime], prn.[EndDateTime], f.[FacilityCode], f.[FacilityDescription], prt.[PackrunTypeDescription],
+  pd.[RequiresInwardsWeights], plt.[IsBinPalletType], p.[ProductCode], p.[ProductDescription], pa.[PalletId], pa.[PalletNumber],
+  ps.[ProductSizeDescription], h.[HandlingUnitDescription], ir.[InwardsReceiptNumber], ir.[ExternalLoadNumber], p.[ProduceId];
+GO
+-- issue 24, GardeLin stock on hand export (010 SohWebApiExport.ExportSohData reads vw_StockOnHandWebApiData, and 008
+-- PalletIndicator.FetchListBySohPallets joins it): a row per pack (Quantity 1) on an in-store pallet (status 1), with
+-- its product, planting, grower (the planting's supplier), the packer of the pack's facility and the pallet's despatch.
+-- No table holds a pallet's available markets, so AvailableMarkets is NULL.
+CREATE VIEW [dbo].[vw_StockOnHandWebApiData] AS
+SELECT pa.[PalletId] AS [palletid], pa.[PalletNumber], 1 AS [Quantity], pr.[ProductCode], v.[VarietyCode], pl.[PlantingCode],
+  pk.[HarvestDate], sup.[SupplierCode], pt.[PalletTypeCode], pa.[MixedMaterial], pa.[PartPallet], f.[FacilityCode], pa.[FacilityId],
+  pk.[PackedOnDate], NULL AS [AvailableMarkets], pr.[BrandID] AS [BrandId], pr.[GradeId], sup.[MarketerId], pkr.[PackerCode],
+  pkr.[PackerDescription], pkr.[PackerPackingCode], dp.[DespatchId], pa.[PalletStatusId] AS [PalletStatusID],
+  ps.[PalletStatusDescription], sm.[SupplierId], pk.[ProductID] AS [ProductId], pk.[PlantingID] AS [PlantingId],
+  pa.[AlternatePalletNumber]
+FROM [dbo].[Pallet] pa
+  INNER JOIN [dbo].[Pack] pk ON pk.[PalletID] = pa.[PalletId] AND pk.[DeletedDate] = '20991231'
+  LEFT JOIN [dbo].[Product] pr ON pr.[ProductId] = pk.[ProductID]
+  LEFT JOIN [dbo].[Variety] v ON v.[VarietyId] = pr.[VarietyId]
+  LEFT JOIN [dbo].[Planting] pl ON pl.[PlantingId] = pk.[PlantingID]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = pl.[SupplierModuleId]
+  LEFT JOIN [dbo].[Supplier] sup ON sup.[SupplierId] = sm.[SupplierId]
+  LEFT JOIN [dbo].[PalletType] pt ON pt.[PalletTypeID] = pa.[PalletTypeId]
+  LEFT JOIN [dbo].[PalletStatus] ps ON ps.[PalletStatusID] = pa.[PalletStatusId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = pa.[FacilityId]
+  LEFT JOIN [dbo].[Facility] pf ON pf.[FacilityId] = pk.[FacilityId]
+  LEFT JOIN [dbo].[Packer] pkr ON pkr.[PackerId] = pf.[PackerId]
+  LEFT JOIN [dbo].[DespatchPallet] dp ON dp.[PalletId] = pa.[PalletId] AND dp.[DeletedDate] = '20991231'
+WHERE pa.[DeletedDate] = '20991231' AND pa.[PalletStatusId] = 1;
+GO
+-- issue 24, GardeLin stock on hand export (006 OriginalPalletDataHelper.InitCache, for SohWebApiExport's pallet lines):
+-- the packs of a pallet made from another (Pallet.SourcePalletId), counted per source pallet, product, planting,
+-- harvest and pack date.
+CREATE VIEW [dbo].[vw_OriginalPalletData] AS
+SELECT pa.[PalletId], pa.[PalletNumber], src.[PalletNumber] AS [OriginalPallet], pk.[ProductID], pk.[PlantingID], pk.[HarvestDate],
+  pk.[PackedOnDate], COUNT(pk.[PackID]) AS [Quantity]
+FROM [dbo].[Pallet] pa
+  INNER JOIN [dbo].[Pallet] src ON src.[PalletId] = pa.[SourcePalletId]
+  INNER JOIN [dbo].[Pack] pk ON pk.[PalletID] = pa.[PalletId] AND pk.[DeletedDate] = '20991231'
+GROUP BY pa.[PalletId], pa.[PalletNumber], src.[PalletNumber], pk.[ProductID], pk.[PlantingID], pk.[HarvestDate], pk.[PackedOnDate];
+GO
+-- issue 24, GardeLin dispatch export (010 DispatchWebApiExport.ExportDispatchData reads vw_DespatchWebApiData for a
+-- sale): a row per despatched pack (DespatchPack, Quantity 1) with its despatch, order, customer, delivery address,
+-- order line, pallet, packrun, planting and grower (the planting's supplier), the packer of the pack's facility; the
+-- shipment fields are the order's, the container's the despatch's. ProductLineCode is made as 010's
+-- PalletLineDataFetch makes it; OriginalPalletNumber is the number of the pallet it was made from (Pallet.SourcePalletId).
+-- No table holds a pallet's temperature recorder, so TempRecorderSeperated is NULL.
+CREATE VIEW [dbo].[vw_DespatchWebApiData] AS
+SELECT d.[DespatchID], d.[OrderID], d.[DespatchRef], d.[DespatchDate], ot.[OrderTypeDescription], o.[PONumber] AS [CustomerRef],
+  o.[GardeLinRequestId], c.[CustomerCode], mk.[MarketCode], tc.[TransportCompanyCode], da.[GardeLinCode] AS [DeliveryAddressCode],
+  m.[MarketerCode], f.[FacilityCode], d.[ContainerNumber], ct.[ContainerTypeCode], d.[SealNumber], d.[TempRecorder1] AS [TempRecorder],
+  pa.[PalletNumber], pt.[PalletTypeCode], sf.[FacilityCode] AS [SourceFacility], prn.[PackrunCode], prn.[StartDateTime],
+  prt.[PackrunTypeDescription], pl.[PlantingCode], sup.[SupplierCode] AS [GrowerCode], sup.[SupplierCode], v.[VarietyCode],
+  CAST(pk.[BatchId] AS varchar) + '_' + CAST(prn.[PackrunId] AS varchar) + '_' + CAST(pk.[ProductID] AS varchar) + '_'
+    + CONVERT(varchar(8), pk.[HarvestDate], 112) + '_' + CONVERT(varchar(8), pk.[PackedOnDate], 112) AS [ProductLineCode],
+  pr.[ProductCode], pk.[PackedOnDate], pk.[BestBeforeDate], 1 AS [Quantity], pk.[Weight], hu.[CountUnitsAtPalletLevel],
+  pr.[SendToGardeLinAsKg], d.[DeletedDate], sc.[ShippingCompanyName], st.[ShipmentTypeCode], lp.[PortCode] AS [LoadPortCode],
+  dpt.[PortCode] AS [DestinationPortCode], d.[EstDepartureDate], d.[EstimatedArrivalDate], vs.[VesselCode], vs.[VesselDescription],
+  o.[Voyage], o.[GardeLinConnectionId], pkr.[PackerCode], pk.[HarvestDate], o.[CustomOrderNumber], pk.[ProductID] AS [ProductId],
+  pk.[PlantingID] AS [PlantingId], pa.[PalletId], prn.[PackrunId], src.[PalletNumber] AS [OriginalPalletNumber], cu.[CurrencyCode],
+  ol.[PricePerUnit], o.[ExchangeRate], o.[DocumentCutOff], o.[WaybillNumber], o.[CutOff], o.[ContainerReleaseNo],
+  d.[TemperatureSetting], d.[VentSetting], o.[BookingRefNo], o.[ExportPermitNumber], d.[HumiditySetting],
+  NULL AS [TempRecorderSeperated], ol.[RequestLineId] AS [GardeLinRequestLineId], pat.[PackingAttributeCode],
+  prn.[PackrunTypeID], pa.[AlternatePalletNumber]
+FROM [dbo].[DespatchPack] dpk
+  INNER JOIN [dbo].[Despatch] d ON d.[DespatchID] = dpk.[DespatchId]
+  INNER JOIN [dbo].[Pack] pk ON pk.[PackID] = dpk.[PackId]
+  INNER JOIN [dbo].[Pallet] pa ON pa.[PalletId] = dpk.[PalletId]
+  LEFT JOIN [dbo].[Pallet] src ON src.[PalletId] = pa.[SourcePalletId]
+  LEFT JOIN [dbo].[PalletType] pt ON pt.[PalletTypeID] = pa.[PalletTypeId]
+  LEFT JOIN [dbo].[Order] o ON o.[OrderID] = d.[OrderID]
+  LEFT JOIN [dbo].[OrderType] ot ON ot.[OrderTypeID] = o.[OrderTypeID]
+  LEFT JOIN [dbo].[OrderLine] ol ON ol.[OrderLineID] = dpk.[DispatchedOrderLineId]
+  LEFT JOIN [dbo].[Customer] c ON c.[CustomerID] = o.[CustomerID]
+  LEFT JOIN [dbo].[Market] mk ON mk.[MarketId] = o.[MarketId]
+  LEFT JOIN [dbo].[Marketer] m ON m.[MarketerId] = o.[MarketerId]
+  LEFT JOIN [dbo].[Currency] cu ON cu.[CurrencyId] = o.[CurrencyId]
+  LEFT JOIN [dbo].[ShippingCompany] sc ON sc.[ShippingCompanyId] = o.[ShippingCompanyId]
+  LEFT JOIN [dbo].[ShipmentType] st ON st.[ShipmentTypeId] = o.[ShipmentTypeId]
+  LEFT JOIN [dbo].[Port] lp ON lp.[PortId] = o.[LoadPortId]
+  LEFT JOIN [dbo].[Port] dpt ON dpt.[PortId] = o.[PortId]
+  LEFT JOIN [dbo].[Vessel] vs ON vs.[VesselId] = o.[VesselId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = o.[FacilityId]
+  LEFT JOIN [dbo].[Facility] sf ON sf.[FacilityId] = d.[SourceFacilityId]
+  LEFT JOIN [dbo].[TransportCompany] tc ON tc.[TransportCompanyId] = d.[LocalTransportCompanyID]
+  LEFT JOIN [dbo].[EntityAddress] da ON da.[EntityAddressId] = d.[EntityAddressID]
+  LEFT JOIN [dbo].[ContainerType] ct ON ct.[ContainerTypeId] = d.[ContainerTypeId]
+  LEFT JOIN [dbo].[Product] pr ON pr.[ProductId] = pk.[ProductID]
+  LEFT JOIN [dbo].[Variety] v ON v.[VarietyId] = pr.[VarietyId]
+  LEFT JOIN [dbo].[HandlingUnit] hu ON hu.[HandlingUnitId] = pr.[HandlingUnitId]
+  LEFT JOIN [dbo].[PackJob] pj ON pj.[PackJobID] = pk.[PackJobID]
+  LEFT JOIN [dbo].[Packrun] prn ON prn.[PackrunId] = pj.[PackrunID]
+  LEFT JOIN [dbo].[PackrunType] prt ON prt.[PackrunTypeID] = prn.[PackrunTypeID]
+  LEFT JOIN [dbo].[PackingAttribute] pat ON pat.[PackingAttributeId] = prn.[PackingAttributeId]
+  LEFT JOIN [dbo].[Planting] pl ON pl.[PlantingId] = pk.[PlantingID]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = pl.[SupplierModuleId]
+  LEFT JOIN [dbo].[Supplier] sup ON sup.[SupplierId] = sm.[SupplierId]
+  LEFT JOIN [dbo].[Facility] pf ON pf.[FacilityId] = pk.[FacilityId]
+  LEFT JOIN [dbo].[Packer] pkr ON pkr.[PackerId] = pf.[PackerId]
+WHERE dpk.[DeletedDate] = '20991231';
+GO
+-- issue 24, GardeLin pack summary export (010 PackSummaryWebApiExport through PackSummaryWebApiExportDataFetch reads
+-- vw_GardeLinPackrunSummaryData): a packrun's summary per product (PackrunSummary) with its packrun, type, packing
+-- attribute, planting, grower and the packer of the packrun's facility; pack, harvest and expiry dates are those of the
+-- packrun's pack job of the product (PackJob's PackedOnDate, HarvestDate, BestBeforeDate); the season the planting's.
+-- No table ties a summary to a pallet, so PalletNumber is NULL.
+CREATE VIEW [dbo].[vw_GardeLinPackrunSummaryData] AS
+SELECT ps.[PackrunSummaryId], ps.[PackrunID], prn.[PackrunCode] AS [ProductionRunCode], prn.[StartDateTime] AS [ProductionRunDate],
+  sup.[SupplierCode] AS [GrowerCode], pl.[PlantingCode] AS [ProductionAreaCode], pr.[ProductCode], pj.[PackedOnDate] AS [PackDate],
+  pj.[HarvestDate], pj.[BestBeforeDate] AS [ExpiryDate], ps.[Quantity], ps.[ExportedToGardeLin], ps.[Weight], prn.[PackrunTypeID],
+  prt.[PackrunTypeDescription] AS [ProductionRunTypeDescription], pr.[GradeId], pr.[BrandID], sm.[SupplierId],
+  pkr.[PackerCode] AS [PackhouseCode], sup.[MarketerId], NULL AS [PalletNumber], pl.[SeasonId], pat.[PackingAttributeCode]
+FROM [dbo].[PackrunSummary] ps
+  INNER JOIN [dbo].[Packrun] prn ON prn.[PackrunId] = ps.[PackrunID]
+  LEFT JOIN [dbo].[PackJob] pj ON pj.[PackrunID] = ps.[PackrunID] AND pj.[ProductID] = ps.[ProductID] AND pj.[DeletedDate] = '20991231'
+  LEFT JOIN [dbo].[Product] pr ON pr.[ProductId] = ps.[ProductID]
+  LEFT JOIN [dbo].[PackrunType] prt ON prt.[PackrunTypeID] = prn.[PackrunTypeID]
+  LEFT JOIN [dbo].[PackingAttribute] pat ON pat.[PackingAttributeId] = prn.[PackingAttributeId]
+  LEFT JOIN [dbo].[Planting] pl ON pl.[PlantingId] = prn.[PlantingId]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = pl.[SupplierModuleId]
+  LEFT JOIN [dbo].[Supplier] sup ON sup.[SupplierId] = sm.[SupplierId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = prn.[FacilityId]
+  LEFT JOIN [dbo].[Packer] pkr ON pkr.[PackerId] = f.[PackerId]
+WHERE ps.[DeletedDate] = '20991231';
+GO
+-- issue 24, GardeLin pack summary export (PackSummaryWebApiExportDataFetch.GetMarketExclusions reads
+-- vw_GardeLinPackrunSummaryMarketData): the markets set on a packrun's QC lots (PackrunQCLotMarket). No table holds
+-- an export flag for them, so ExportedToGardeLin is NULL.
+CREATE VIEW [dbo].[vw_GardeLinPackrunSummaryMarketData] AS
+SELECT prn.[PackrunId] AS [PackRunId], prn.[PackrunCode], NULL AS [ExportedToGardeLin], mk.[MarketCode]
+FROM [dbo].[PackrunQCLotMarket] lm
+  INNER JOIN [dbo].[PackrunQCLot] l ON l.[PackrunQCLotId] = lm.[PackrunQCLotId]
+  INNER JOIN [dbo].[Packrun] prn ON prn.[PackrunId] = l.[PackrunId]
+  INNER JOIN [dbo].[Market] mk ON mk.[MarketId] = lm.[MarketId]
+WHERE lm.[DeletedDate] = '20991231';
+GO
+-- issue 24, GardeLin pack summary export (PackSummaryWebApiExportDataFetch.GetTippedSummaryData reads
+-- vw_GardeLinTippedPackrunSummaryData): a row per pack (Quantity 1) on a pallet tipped onto a packrun
+-- (Pallet.TippedPackrunId), with the packrun it was packed on (its pack job's) as the source; each run's code, date,
+-- type, planting and grower; the product's grade and brand, the source grower's supplier and marketer.
+CREATE VIEW [dbo].[vw_GardeLinTippedPackrunSummaryData] AS
+SELECT ton.[PackrunId] AS [TippedOnPackrunId], ton.[PackrunCode] AS [TippedOnProductionRunCode], src.[PackrunId] AS [SourcePackrunId],
+  src.[PackrunCode] AS [SourceProductionRunCode], pr.[ProductCode], 1 AS [Quantity], pk.[Weight],
+  ton.[StartDateTime] AS [TippedOnProductionRunDate], src.[StartDateTime] AS [SourceProductionRunDate],
+  tont.[PackrunTypeDescription] AS [TippedOnProductionRunType], srct.[PackrunTypeDescription] AS [SourceProductionRunType],
+  tonpl.[PlantingCode] AS [TippedOnProductionRunAreaCode], srcpl.[PlantingCode] AS [SourceProductionRunAreaCode],
+  tonsup.[SupplierCode] AS [TippedOnProductionRunGrowerCode], srcsup.[SupplierCode] AS [SourceProductionRunGrowerCode],
+  ton.[PackrunStatusID], ton.[TippedSummaryExportedToGardeLin], ton.[Active], pr.[GradeId], pr.[BrandID] AS [BrandId],
+  srcsup.[SupplierId], srcsup.[MarketerId]
+FROM [dbo].[Pallet] pa
+  INNER JOIN [dbo].[Packrun] ton ON ton.[PackrunId] = pa.[TippedPackrunId]
+  INNER JOIN [dbo].[Pack] pk ON pk.[PalletID] = pa.[PalletId]
+  INNER JOIN [dbo].[PackJob] pj ON pj.[PackJobID] = pk.[PackJobID]
+  INNER JOIN [dbo].[Packrun] src ON src.[PackrunId] = pj.[PackrunID]
+  LEFT JOIN [dbo].[Product] pr ON pr.[ProductId] = pk.[ProductID]
+  LEFT JOIN [dbo].[PackrunType] tont ON tont.[PackrunTypeID] = ton.[PackrunTypeID]
+  LEFT JOIN [dbo].[PackrunType] srct ON srct.[PackrunTypeID] = src.[PackrunTypeID]
+  LEFT JOIN [dbo].[Planting] tonpl ON tonpl.[PlantingId] = ton.[PlantingId]
+  LEFT JOIN [dbo].[SupplierModule] tonsm ON tonsm.[SupplierModuleId] = tonpl.[SupplierModuleId]
+  LEFT JOIN [dbo].[Supplier] tonsup ON tonsup.[SupplierId] = tonsm.[SupplierId]
+  LEFT JOIN [dbo].[Planting] srcpl ON srcpl.[PlantingId] = src.[PlantingId]
+  LEFT JOIN [dbo].[SupplierModule] srcsm ON srcsm.[SupplierModuleId] = srcpl.[SupplierModuleId]
+  LEFT JOIN [dbo].[Supplier] srcsup ON srcsup.[SupplierId] = srcsm.[SupplierId]
+WHERE pa.[DeletedDate] = '20991231';
+GO
+-- issue 24, GardeLin inventory import (011 WebApiInventoryImporter caches the transfer's products through 008
+-- Product.FetchList, which joins vw_ProductPalletTypePackagingMaterials on ProductId): each product's pallet types
+-- (ProductToPalletType) with the type's description, the packaging material set's description and the units per pallet.
+CREATE VIEW [dbo].[vw_ProductPalletTypePackagingMaterials] AS
+SELECT ppt.[ProductId], pt.[PalletTypeDescription] AS [PalletType], ms.[PackagingMaterialSetDescription] AS [PackagingMaterialSet],
+  ppt.[UnitsPerPallet]
+FROM [dbo].[ProductToPalletType] ppt
+  INNER JOIN [dbo].[PalletType] pt ON pt.[PalletTypeID] = ppt.[PalletTypeId]
+  LEFT JOIN [dbo].[PackagingMaterialSet] ms ON ms.[PackagingMaterialSetId] = ppt.[PackagingMaterialSetId]
+WHERE ppt.[DeletedDate] = '20991231';
+GO
+-- the sort key of order line numbers, packrun codes and pallet numbers (Order.9, ReportDataFactory, the packrun invoice lines,
+-- vw_DeclarationOfIntentReport, the SmartFresh despatch EDI export ORDER BY it): the text right-aligned in twenty characters
+-- padded with zeros, so that numbers sort by value ('2' before '10') and shorter codes before longer ones.
+CREATE FUNCTION [dbo].[fnSortNumericAlpha] (@Value NVARCHAR(100)) RETURNS NVARCHAR(100) AS
+BEGIN
+  RETURN RIGHT('00000000000000000000' + ISNULL(@Value, ''), 20)
+END
 -- issue 18 / FetchPickerStats (the handhelds' picker stats, vw_PickerStats): the packs of each picker at each pick rate on the
 -- pallets of a receipt, counted a receipted date.
 CREATE VIEW [dbo].[vw_PickerStats] AS

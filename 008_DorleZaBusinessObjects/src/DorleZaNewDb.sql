@@ -5992,6 +5992,7 @@ CREATE FUNCTION [dbo].[fnSortNumericAlpha] (@Value NVARCHAR(100)) RETURNS NVARCH
 BEGIN
   RETURN RIGHT('00000000000000000000' + ISNULL(@Value, ''), 20)
 END
+GO
 -- issue 18 / FetchPickerStats (the handhelds' picker stats, vw_PickerStats): the packs of each picker at each pick rate on the
 -- pallets of a receipt, counted a receipted date.
 CREATE VIEW [dbo].[vw_PickerStats] AS

@@ -226,6 +226,10 @@ Public Class DorleZaConstants
     ''' CreateOrAmendPalletTemperature and RemovePalletTemperatureValue (Pallet.CreatePalletTemperatures) are the
     ''' PalletTemperatureChange and PalletDespatchTemperature that Process sends to Process_ChangePalletTemperature,
     ''' which writes a pallet's temperature of a type, or removes it for the second (its [remove] flag).
+    ''' TipBin (Pallet.TipPalletsToPackrun) and Tip_Pallet, for which the bin tip handlers record the packrun on the bin,
+    ''' are TransType's BinTipped (4), whose time the packrun's tipped bins read. BulkPackReturnProduct, the tipped bins' packs
+    ''' (Pallet.TipPalletsToPackrun), is the PackUngrade that Process sends to the pack tip handlers (each pack's status, weight
+    ''' and pallet as given, the packrun queued).
     ''' TT28_DespatchPallet and TT32_UndespatchPallet (Pallet.DespatchScannedPallet, the data service's DespatchPallet and
     ''' UndespatchPallet) are DespatchPallet and UndespatchPallet, which DispatchPallets tells apart. DespatchPallet, whose
     ''' handler Process_PalletDespatch despatches a pallet only for PalletDispatch and its packs only for BulkPalletDespatch
@@ -264,7 +268,7 @@ Public Class DorleZaConstants
         BinTipped = 4
         BinTipReversal = 119
         BulkInsertTransactionRecords = 120
-        BulkPackReturnProduct = 121
+        BulkPackReturnProduct = PackUngrade
         BulkPalletDespatch = PalletDespatch
         ChangeBinDetails = 123
         ChangeInternalPicker = 124
@@ -543,8 +547,8 @@ Public Class DorleZaConstants
         StockTakeAdjustmentPackaging = 376
         StockToDispatch = 377
         SupplyGrainger = 378
-        Tip_Pallet = 379
-        TipBin = 380
+        Tip_Pallet = BinTipped
+        TipBin = BinTipped
         Tipping = 381
         TipWholeBin = 382
         Transfer = 383

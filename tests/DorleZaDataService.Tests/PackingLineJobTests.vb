@@ -33,6 +33,50 @@ Partial Public Class HostedServiceTests
     End Sub
 
     <Fact>
+    Public Sub ScanningPacksOntoAPalletMovesThemAndRefusesAnUnknownPack()
+        Dim args = _host.App.SysArgs
+        ' Two instore packs of a pack job, on no pallet, and a new pallet.
+        Dim job As PackJob = NewPackJob()
+        Dim errMsg As String = "", first As Pack = Nothing, second As Pack = Nothing
+        HostedServiceFixture.Succeeded(New Pack(args).CreatePacks(job, errMsg, first, PackStatus.PackStatusIndex.Instore))
+        HostedServiceFixture.Succeeded(New Pack(args).CreatePacks(job, errMsg, second, PackStatus.PackStatusIndex.Instore))
+        Dim allowMixed As Boolean, palletId As Integer
+        Dim number As String = _host.Service.CreateNewPallet(allowMixed, palletId, "station1", -1, _host.FacilityId)
+
+        Dim palletPacks As DataTable = Nothing, failedRepalletisation As Boolean
+        Assert.True("True" = _host.Service.ScanPackToPallet(number, first.LookupField, allowMixed, errMsg, palletPacks, True, "station1", False, failedRepalletisation), errMsg)
+        Assert.True(_host.Service.ScanPacksToPallet(number, {second.LookupField}, allowMixed, errMsg, palletPacks, True, "station1", False, failedRepalletisation), errMsg)
+        Dim onPallet = New Pack(args).ListAsPacks(New Pack.FilterArguments With {.PalletId = palletId})
+        Assert.Equal({first.LookupField, second.LookupField}.OrderBy(Function(n) n), onPallet.Select(Function(p) p.LookupField).OrderBy(Function(n) n))
+        ' The answer lists the packs just scanned; the pallet's lines roll up its two packs.
+        Assert.Equal({second.LookupField}, palletPacks.AsEnumerable().Select(Function(r) CStr(r("PackNumber"))))
+        Dim lines = New PalletLine(args).ListAsPalletLinesByPalletId(palletId, Torvovia.Interfaces.Constants.EmptyDateValue)
+        Assert.Equal(2D, Assert.Single(lines).Quantity)
+
+        Assert.Equal("False", _host.Service.ScanPackToPallet(number, "NOPACK1", allowMixed, errMsg, palletPacks, True, "station1", False, failedRepalletisation))
+        Assert.NotEmpty(errMsg)
+    End Sub
+
+    <Fact>
+    Public Sub BinFillingAddsAWeighedPackToABinDeletesItAndRefusesAnUnknownBin()
+        Dim args = _host.App.SysArgs
+        Dim job As PackJob = NewPackJob()
+        Dim allowMixed As Boolean, binId As Integer
+        Dim bin As String = _host.Service.CreateNewPallet(allowMixed, binId, "filler1", -1, _host.FacilityId)
+
+        Dim errMsg As String = ""
+        Assert.True(_host.Service.AddPackToPallet(bin, CInt(job.ID), 12.5D, errMsg, "", False), errMsg)
+        Dim pack As Pack = Assert.Single(New Pack(args).ListAsPacks(New Pack.FilterArguments With {.PalletId = binId}))
+        Assert.Equal((CInt(job.ID), 12.5D), (pack.PackJobId, pack.Weight))
+        Assert.True(_host.Service.DeletePack(pack.LookupField, errMsg), errMsg)
+        Assert.Empty(New Pack(args).ListAsPacks(New Pack.FilterArguments With {.PalletId = binId}))
+
+        Assert.False(_host.Service.AddPackToPallet("NOBIN1", CInt(job.ID), 12.5D, errMsg, "", False))
+        Assert.NotEmpty(errMsg)
+        Assert.False(_host.Service.DeletePack("NOPACK1", errMsg))
+    End Sub
+
+    <Fact>
     Public Sub PalletWeightIsSpreadOverThePacksLessTheTaresAndAnUnknownPalletRefused()
         Dim args = _host.App.SysArgs
         ' An instore pallet of an inwards product whose produce requires inwards weights, on a pallet type of tare 20, with two packs.
@@ -173,7 +217,70 @@ Partial Public Class HostedServiceTests
     End Sub
 
     <Fact>
-    Public Sub ReworkOpensARunAddsAnInstorePackAndRefusesToWasteAnUnknownPack()
+    Public Sub AScannedBinCardMakesItsBinOnTheReceiptAndThePickersStatsCountItsPacks()
+        Dim args = _host.App.SysArgs
+        ' A grower's planting harvested into bins, whose cards 125000-125009 were printed by the facility's packer (code 12).
+        Dim grower As New Supplier(args) With {.SupplierCode = "G9", .DescriptionField = "Grower Nine"}
+        HostedServiceFixture.Succeeded(grower.SaveRecord())
+        Dim block As New SupplierModule(args) With {.SupplierId = CInt(grower.ID), .SupplierModuleCode = "M9", .SupplierModuleDescription = "Block nine"}
+        HostedServiceFixture.Succeeded(block.SaveRecord())
+        Dim planting As New Planting(args)
+        planting.AddNew()
+        planting.PlantingCode = "PL-G9"
+        planting.PlantedDate = Today.AddYears(-1)
+        planting.SupplierModuleId = CInt(block.ID)
+        HostedServiceFixture.Succeeded(planting.SaveRecord())
+        Dim job As PackJob = NewPackJob()
+        Dim bins As New PalletType(args) With {.PalletTypeCode = "BIN9", .PalletTypeDescription = "Field bin"}
+        HostedServiceFixture.Succeeded(bins.SaveRecord())
+        Dim harvest As New HarvestEvent(args) With {.HarvestEventDate = Today, .PlantingId = CInt(planting.ID), .ProductId = job.ProductId,
+            .PalletTypeId = CInt(bins.ID), .FacilityId = _host.FacilityId}
+        HostedServiceFixture.Succeeded(harvest.SaveRecord())
+        Dim site As New Facility(args)
+        HostedServiceFixture.Succeeded(site.OpenRecord(_host.FacilityId))
+        HostedServiceFixture.Succeeded(New BinCardPrintJob(args) With {.HarvestEventId = CInt(harvest.ID), .PackerId = site.PackerId,
+            .StartPalletNumber = 5000, .EndPalletNumber = 5009, .QuantityPrinted = 10, .PrintedDate = Today}.SaveRecord())
+        ' Two of its packs picked by Ann at rate A.
+        Dim crew As New PickerGroup(args) With {.PickerGroupCode = "CREW9", .PickerGroupDescription = "Crew nine"}
+        HostedServiceFixture.Succeeded(crew.SaveRecord())
+        Dim ann As New Picker(args) With {.PickerCode = "ANN", .FirstName = "Ann", .LastName = "Lee", .PayrollCode = "901", .PickerGroupId = CInt(crew.ID)}
+        HostedServiceFixture.Succeeded(ann.SaveRecord())
+        Dim rateA As New PickRate(args) With {.PickRateCode = "A", .PickRateDescription = "Rate A"}
+        HostedServiceFixture.Succeeded(rateA.SaveRecord())
+        Dim receiptId As Integer, receiptNumber As String = ""
+        Assert.Equal("", _host.Service.CreateNewReceipt(receiptId, CInt(grower.ID), Today, receiptNumber, _host.FacilityId, "", "", "", -1, -1, -1, Today, True))
+        Dim scannedPacks As New DataTable("Packs")
+        scannedPacks.Columns.Add("PackNumber", GetType(String))
+        scannedPacks.Columns.Add("PickerId", GetType(Integer))
+        scannedPacks.Rows.Add("FP9001", CInt(ann.ID))
+        scannedPacks.Rows.Add("FP9002", CInt(ann.ID))
+
+        Dim errMsg As String = "", requiresUnits As Boolean = True, units As Decimal = 2D, binDetail As DataTable = Nothing
+        Dim requiresWeight As Boolean, product As String = ""
+        Assert.True("True" = _host.Service.CreateReceiptedBinUnits(errMsg, requiresUnits, units, binDetail, requiresWeight, receiptId,
+            "125001", False, CInt(rateA.ID), scannedPacks, 0D, product, Nothing, "scanner1"), errMsg)
+        Assert.Equal("Apples 18kg", product)
+        Dim bin As New Pallet(args)
+        HostedServiceFixture.Succeeded(bin.OpenRecordByPalletNumber("125001"))
+        Assert.Equal(receiptId, bin.InwardsReceiptId)
+        Assert.Equal({"FP9001", "FP9002"}, bin.Packs.Select(Function(p) p.LookupField).OrderBy(Function(n) n))
+        ' The same card again, and a card of no print job, are refused.
+        Assert.Equal("False", _host.Service.CreateReceiptedBinUnits(errMsg, requiresUnits, units, binDetail, requiresWeight, receiptId,
+            "125001", False, CInt(rateA.ID), Nothing, 0D, product, Nothing, "scanner1"))
+        Assert.Equal("Error scanning bin card: record already exists.", errMsg)
+        Assert.Equal("False", _host.Service.CreateReceiptedBinUnits(errMsg, requiresUnits, units, binDetail, requiresWeight, receiptId,
+            "126001", False, CInt(rateA.ID), Nothing, 0D, product, Nothing, "scanner1"))
+        Assert.StartsWith("Error opening print job for bin card 126001:", errMsg)
+
+        ' Today's stats of Ann's crew: her two packs at rate A.
+        Dim stats As DataTable = _host.Service.FetchPickerStats(crew.ID.ToString())
+        Dim row As DataRow = Assert.Single(stats.AsEnumerable())
+        Assert.Equal(("Ann Lee", "ANN", "CREW9", "A", 2), (CStr(row("PickerName")), CStr(row("PickerCode")), CStr(row("PickerGroupCode")), CStr(row("PickRateCode")), CInt(row("PackCount"))))
+        Assert.Empty(_host.Service.FetchPickerStats("999999").Rows)
+    End Sub
+
+    <Fact>
+    Public Sub ReworkOpensRunsAddsAnInstorePackAndPalletAndRefusesUnknownPacks()
         Dim runId As Integer = _host.Service.CreateReworkRun()
         Dim run As New ReworkRun(_host.App.SysArgs)
         HostedServiceFixture.Succeeded(run.OpenRecord(runId))
@@ -191,6 +298,23 @@ Partial Public Class HostedServiceTests
         Assert.ThrowsAny(Of ServiceModel.FaultException)(Sub() _host.Service.AddPackToReworkRun(pack.LookupField, runId))
         Assert.ThrowsAny(Of ServiceModel.FaultException)(Sub() _host.Service.AddPackToReworkRun("NOPACK1", runId))
         Assert.Single(New ReworkRunPack(_host.App.SysArgs).ListAsReworkRunPacksByReworkRunId(runId, Torvovia.Interfaces.Constants.EmptyDateValue))
+
+        ' An instore pallet's two packs join a second run; a pallet not in store is refused.
+        Dim secondRunId As Integer = _host.Service.CreateReworkRun()
+        Dim allowMixed As Boolean, palletId As Integer
+        Dim number As String = _host.Service.CreateNewPallet(allowMixed, palletId, "station1", -1, _host.FacilityId)
+        Dim job As PackJob = NewPackJob()
+        For i As Integer = 1 To 2
+            HostedServiceFixture.Succeeded(New Pack(_host.App.SysArgs) With {.PalletId = palletId}.CreatePacks(job, errMsg, Nothing, PackStatus.PackStatusIndex.Instore))
+        Next
+        Assert.True(_host.Service.AddPalletToReworkRun(number, secondRunId))
+        Dim palletPackIds = New Pack(_host.App.SysArgs).ListAsPacks(New Pack.FilterArguments With {.PalletId = palletId}).Select(Function(p) CInt(p.ID)).OrderBy(Function(i) i)
+        Assert.Equal(palletPackIds, New ReworkRunPack(_host.App.SysArgs).ListAsReworkRunPacksByReworkRunId(secondRunId, Torvovia.Interfaces.Constants.EmptyDateValue).Select(Function(p) p.PackId).OrderBy(Function(i) i))
+        Dim pallet As New Pallet(_host.App.SysArgs)
+        HostedServiceFixture.Succeeded(pallet.OpenRecord(palletId))
+        pallet.PalletStatusId = PalletStatus.PalletStatusIndex.Tipped
+        HostedServiceFixture.Succeeded(pallet.SaveRecord())
+        Assert.ThrowsAny(Of ServiceModel.FaultException)(Sub() _host.Service.AddPalletToReworkRun(number, secondRunId))
     End Sub
 
     <Fact>
@@ -273,6 +397,63 @@ Partial Public Class HostedServiceTests
     End Sub
 
     <Fact>
+    Public Sub TippingListsAnInstoreBinTipsItOntoThePackrunAndListsItTipped()
+        Dim args = _host.App.SysArgs
+        ' An instore bin of a grower's inwards product in trays, two packs of the packrun's planting.
+        Dim grower As New Supplier(args) With {.SupplierCode = "G5", .DescriptionField = "Grower Five"}
+        HostedServiceFixture.Succeeded(grower.SaveRecord())
+        Dim block As New SupplierModule(args) With {.SupplierId = CInt(grower.ID), .SupplierModuleCode = "M5", .SupplierModuleDescription = "Block five"}
+        HostedServiceFixture.Succeeded(block.SaveRecord())
+        Dim planting As New Planting(args)
+        planting.AddNew()
+        planting.PlantingCode = "PL-G5"
+        planting.PlantedDate = Today.AddYears(-1)
+        planting.SupplierModuleId = CInt(block.ID)
+        HostedServiceFixture.Succeeded(planting.SaveRecord())
+        Dim trays As New HandlingUnit(args) With {.HandlingUnitCode = "TRAY5", .DescriptionField = "Tray"}
+        HostedServiceFixture.Succeeded(trays.SaveRecord())
+        Dim job As PackJob = NewPackJob(plantingId:=CInt(planting.ID))
+        Dim product As New Product(args)
+        HostedServiceFixture.Succeeded(product.OpenRecord(job.ProductId))
+        product.InwardsProduct = True
+        product.HandlingUnitId = CInt(trays.ID)
+        HostedServiceFixture.Succeeded(product.SaveRecord())
+        Dim bins As New PalletType(args) With {.PalletTypeCode = "BIN5", .PalletTypeDescription = "Field bin"}
+        HostedServiceFixture.Succeeded(bins.SaveRecord())
+        Dim allowMixed As Boolean, binId As Integer
+        Dim bin As String = _host.Service.CreateNewPallet(allowMixed, binId, "scale1", CInt(bins.ID), _host.FacilityId)
+        Dim errMsg As String = ""
+        For i As Integer = 1 To 2
+            HostedServiceFixture.Succeeded(New Pack(args) With {.PalletId = binId}.CreatePacks(job, errMsg, Nothing, PackStatus.PackStatusIndex.Instore))
+        Next
+        Dim pallet As New Pallet(args)
+        HostedServiceFixture.Succeeded(pallet.OpenRecord(binId))
+        pallet.PalletStatusId = PalletStatus.PalletStatusIndex.Instore
+        pallet.ProductId = job.ProductId
+        HostedServiceFixture.Succeeded(pallet.SaveRecord())
+
+        Dim isPrepackRetip As Boolean
+        Dim forTipping As DataTable = _host.Service.GetBinsForTipping(-1, _host.FacilityId, True, job.PackrunId, isPrepackRetip)
+        Assert.Equal({bin, bin}, forTipping.AsEnumerable().Where(Function(r) CInt(r("PalletId")) = binId).Select(Function(r) CStr(r("PalletNumber"))))
+        Assert.False(isPrepackRetip)
+
+        Assert.Equal("", _host.Service.TipBin(bin, job.PackrunId, 0D, False, "scale1"))
+        HostedServiceFixture.Succeeded(pallet.OpenRecord(binId))
+        Assert.Equal(PalletStatus.PalletStatusIndex.Tipped, CType(pallet.PalletStatusId, PalletStatus.PalletStatusIndex))
+        Assert.Equal(job.PackrunId, pallet.TippedPackrunId)
+        Dim tippedPacks = New Pack(args).ListAsPacks(New Pack.FilterArguments With {.PalletId = binId})
+        Assert.Equal({CInt(PackStatus.PackStatusIndex.Tipped), CInt(PackStatus.PackStatusIndex.Tipped)}, tippedPacks.Select(Function(p) p.PackStatusId))
+        Assert.DoesNotContain(binId, _host.Service.GetBinsForTipping(-1, _host.FacilityId, True, job.PackrunId, isPrepackRetip).AsEnumerable().Select(Function(r) CInt(r("PalletId"))))
+        ' The packrun's tipped bins, compressed; the same bytes back mean the client's copy is current.
+        Dim bytes As Byte() = _host.Service.GetTippedBinsForPackrun(job.PackrunId, New Byte() {})
+        Dim tipped As DataRow = Assert.Single(Util.GetDataTableFromCompressedBytes(bytes).AsEnumerable())
+        Assert.Equal((bin, 2, "G5"), (CStr(tipped("Pallet Number")), CInt(tipped("PackCount")), CStr(tipped("SupplierCode"))))
+        Assert.False(IsDBNull(tipped("Tip Time")))
+        Assert.Null(_host.Service.GetTippedBinsForPackrun(job.PackrunId, bytes))
+        Assert.StartsWith($"Pallet {bin} is not in store.", _host.Service.TipBin(bin, job.PackrunId, 0D, False, "scale1"))
+    End Sub
+
+    <Fact>
     Public Sub TippingRefusesABinAlreadyTippedAndAnUnknownBin()
         Dim job As PackJob = NewPackJob()
         Dim allowMixed As Boolean, binId As Integer
@@ -289,8 +470,8 @@ Partial Public Class HostedServiceTests
         Assert.Equal("No packs on the selected pallet/bin(s) found for tipping", _host.Service.TipBin("NOBIN1", job.PackrunId, 0D, False, "scale1"))
     End Sub
 
-    ''' <summary>A pack job on a packrun of the facility, packing a product.</summary>
-    Private Function NewPackJob(Optional labelTypeId As Integer = -1) As PackJob
+    ''' <summary>A pack job on a packrun of the facility (of a planting, if given), packing a product.</summary>
+    Private Function NewPackJob(Optional labelTypeId As Integer = -1, Optional plantingId As Integer = -1) As PackJob
         Dim args = _host.App.SysArgs
         Dim group As New ProductGroup(args) With {.ProductGroupCode = $"G{Guid.NewGuid().ToString("N").Substring(0, 6)}", .DescriptionField = "Apples"}
         HostedServiceFixture.Succeeded(group.SaveRecord())
@@ -299,7 +480,7 @@ Partial Public Class HostedServiceTests
         HostedServiceFixture.Succeeded(product.SaveRecord())
         Dim payRun As New PaymentRun(args) With {.PaymentRunNumber = $"PR{product.ID}"}
         HostedServiceFixture.Succeeded(payRun.SaveRecord())
-        Dim run As New Packrun(args) With {.FacilityId = _host.FacilityId, .PaymentRunId = CInt(payRun.ID)}
+        Dim run As New Packrun(args) With {.FacilityId = _host.FacilityId, .PaymentRunId = CInt(payRun.ID), .PlantingId = plantingId}
         HostedServiceFixture.Succeeded(run.SaveRecord())
         Dim job As New PackJob(args) With {.PackrunId = CInt(run.ID), .ProductId = CInt(product.ID), .PackedOnDate = Today, .BestBeforeDate = Today.AddDays(30), .DisplayUntilDate = Today.AddDays(30), .LabelTypeId = labelTypeId}
         HostedServiceFixture.Succeeded(job.SaveRecord())

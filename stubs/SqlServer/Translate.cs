@@ -88,13 +88,13 @@ namespace SqlServerStandIn
             return sb.ToString();
         }
 
-        /// <summary>Drops what MariaDB has no use for: table hints, storage clauses, CLUSTERED.</summary>
+        /// <summary>Drops what MariaDB has no use for: table and query hints (OPTION (...)), storage clauses, CLUSTERED.</summary>
         private static void Cleanup(List<Tok> L)
         {
             for (int i = 0; i < L.Count; i++)
             {
                 Tok t = L[i];
-                if (t.Is("WITH") && i + 1 < L.Count && L[i + 1].Kind == K.Paren) { L.RemoveRange(i, 2); i--; }
+                if ((t.Is("WITH") || t.Is("OPTION")) && i + 1 < L.Count && L[i + 1].Kind == K.Paren) { L.RemoveRange(i, 2); i--; }
                 else if (t.Kind == K.Paren && t.Kids.Count >= 1 && t.Kids.All(k => k.IsOp(",") || k.Kind == K.Word && Hints.Contains(k.Text))
                          && i > 0 && (L[i - 1].IsName || L[i - 1].Kind == K.Raw)) { L.RemoveAt(i); i--; }
                 else if ((t.Is("ON") || t.Is("TEXTIMAGE_ON")) && i + 1 < L.Count && (L[i + 1].Is("PRIMARY") || L[i + 1].Kind == K.Quoted && L[i + 1].Text.Equals("PRIMARY", StringComparison.OrdinalIgnoreCase))

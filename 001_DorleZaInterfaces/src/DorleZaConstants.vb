@@ -227,6 +227,8 @@ Public Class DorleZaConstants
     ''' handler Process_PalletDespatch despatches a pallet only for PalletDispatch and its packs only for BulkPalletDespatch
     ''' (or DespatchLine), is PalletDespatch, and so is BulkPalletDespatch; UndespatchPallet is PalletDespatchPallet, which
     ''' Process sends to the same handler, where any other type undespatches the pallet and its packs.
+    ''' ScanPalletOntoTruck (TruckLoadPallet's loading of pallets) is the LoadTruck that puts them on the truck load, and
+    ''' RemovePalletFromTruck (TruckLoadPallet.RemovePalletFromTruck) the UnLoadTruck that records their removal.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -498,7 +500,7 @@ Public Class DorleZaConstants
         RemoveDebitPacks = 344
         RemoveFromReworkRun = 345
         RemoveIndicatorFromPallet = 346
-        RemovePalletFromTruck = 347
+        RemovePalletFromTruck = UnLoadTruck
         RemovePalletTemperatureValue = 348
         Repack_Pallet = 349
         RepackHandlingUnitStore = 350
@@ -518,7 +520,7 @@ Public Class DorleZaConstants
         RollupPallet = 361
         SalesOrderAllocateUpliftPallets = 362
         ScanPackstocktake = 363
-        ScanPalletOntoTruck = 364
+        ScanPalletOntoTruck = LoadTruck
         ScanPreweighPack = 365
         ScanPreweighPallet = 366
         SeedBatchPutOut = 367

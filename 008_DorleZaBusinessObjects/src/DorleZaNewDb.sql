@@ -5480,3 +5480,66 @@ FROM [dbo].[DespatchPack]
   LEFT JOIN [dbo].[SupplierModule] ON Planting.SupplierModuleId = SupplierModule.SupplierModuleId
   LEFT JOIN [dbo].[Supplier] ON SupplierModule.SupplierId = Supplier.SupplierId;
 GO
+-- issue 19 / truck loads (the data service's GetTruckLoadPallets: TruckLoadPallet.FetchListForGrid joins a pallet's room and
+-- row and shows 'N/A' for LocationRoomId or LocationRowId -1, the ids of an unlocated pallet, as AddPalletsToTruckLoad leaves it)
+INSERT INTO [dbo].[LocationRoom] ([LocationRoomId], [LocationRoomCode], [LocationRoomDescription]) VALUES (-1, 'N/A', 'N/A');
+INSERT INTO [dbo].[LocationRow] ([LocationRowId], [LocationRowCode]) VALUES (-1, 'N/A');
+GO
+-- issue 19 / truck loads (the data service's PrintTruckLoad: ReportDataFactory.GetTruckLoadsReportDataSource, which groups
+-- it by pallet): one row a pack of each pallet on a truck load (Quantity 1), with its driver, transport company, the despatch
+-- it was loaded for, that despatch's order, customer and address; the spaces loaded, which no table holds, NULL.
+CREATE VIEW [dbo].[vw_TruckLoadsReport] AS
+SELECT Pallet.PalletNumber, TruckLoad.DriverId, Driver.DriverCode, 1 AS Quantity, Pack.ProductID AS ProductId, Product.ProductDescription,
+  Variety.VarietyCode, Variety.VarietyDescription, Product.ProduceId, Produce.ProduceCode, Produce.ProduceDescription, Product.VarietyId,
+  Product.ProductCode, TruckLoad.TransportCompanyId, TransportCompany.TransportCompanyCode, TransportCompany.TransportCompanyDescription,
+  Driver.DriverName, Customer.CustomerID, Customer.CustomerCode, Customer.CustomerDescription, TruckLoadPallet.PalletId, [Order].OrderID,
+  [Order].OrderNumber, Pallet.PalletStatusId AS PalletStatusID, PalletStatus.PalletStatusDescription, TruckLoad.TruckLoadDate,
+  TruckLoadPallet.TruckLoadId, TruckLoadPallet.TruckLoadPosition, Despatch.DespatchRef, Despatch.DespatchDate, TruckLoad.TruckLoadNumber,
+  Despatch.EstimatedArrivalDate, [Order].PONumber, CONCAT(EntityAddress.StreetNumber, ' ', EntityAddress.StreetRoad, ', ', EntityAddress.Suburb,
+  ', ', EntityAddress.CityTown) AS DespatchAddress, Customer.ExportCustomer, [Order].CustomOrderNumber AS CustRef, TruckLoad.ActualDepartureDate,
+  TruckLoad.FullSpaces AS TruckSpaces, CAST(NULL AS INT) AS LoadedSpaces, Despatch.PalletSpaces AS DespatchSpaces
+FROM [dbo].[TruckLoadPallet]
+  INNER JOIN [dbo].[TruckLoad] ON TruckLoadPallet.TruckLoadId = TruckLoad.TruckLoadId
+  INNER JOIN [dbo].[Pallet] ON TruckLoadPallet.PalletId = Pallet.PalletId
+  LEFT JOIN [dbo].[Pack] ON Pack.PalletID = Pallet.PalletId
+  LEFT JOIN [dbo].[Product] ON Pack.ProductID = Product.ProductId
+  LEFT JOIN [dbo].[Variety] ON Product.VarietyId = Variety.VarietyId
+  LEFT JOIN [dbo].[Produce] ON Product.ProduceId = Produce.ProduceId
+  LEFT JOIN [dbo].[Driver] ON TruckLoad.DriverId = Driver.DriverId
+  LEFT JOIN [dbo].[TransportCompany] ON TruckLoad.TransportCompanyId = TransportCompany.TransportCompanyId
+  LEFT JOIN [dbo].[PalletStatus] ON Pallet.PalletStatusId = PalletStatus.PalletStatusID
+  LEFT JOIN [dbo].[Despatch] ON TruckLoadPallet.DespatchId = Despatch.DespatchID
+  LEFT JOIN [dbo].[Order] ON Despatch.OrderID = [Order].OrderID
+  LEFT JOIN [dbo].[Customer] ON [Order].CustomerID = Customer.CustomerID
+  LEFT JOIN [dbo].[EntityAddress] ON Despatch.EntityAddressID = EntityAddress.EntityAddressId;
+GO
+-- issue 19 / truck loads (the data service's GetTruckLoadDespatchingList and PrintTruckLoadDispatchReport): one row a pack of
+-- each pallet despatched on a despatch of a truck load (Quantity 1; the list sums them a pallet), with the load's driver,
+-- transport company and facility, the despatch's order and customer, the pallet's room, type and product, and its truck load
+-- pallet row where it is loaded; the destination region, which no table holds, NULL.
+CREATE VIEW [dbo].[vw_TabletTruckLoadDespatchingData] AS
+SELECT TruckLoad.TruckLoadId, TruckLoad.TruckLoadNumber, TruckLoad.TruckLoadDate, TransportCompany.TransportCompanyDescription, [Order].OrderNumber,
+  Customer.CustomerDescription, Pallet.PalletNumber AS DespatchPalletNumber, LocationRoom.LocationRoomCode, Product.ProductDescription,
+  TruckLoadPallet.LoadedDate, Despatch.DespatchID, Despatch.DespatchRef, Despatch.OrderID, TruckLoad.TransportCompanyId,
+  TruckLoadPallet.TruckLoadPalletId, TruckLoadPallet.PalletId AS LoadedPalletId, Product.ProductCode, Pack.ProductID AS ProductId,
+  DespatchPallet.PalletId AS DespatchPalletId, Pallet.PalletStatusId AS DespatchPalletStatusId, TruckLoad.FacilityId,
+  TransportCompany.TransportCompanyCode, CASE WHEN TruckLoadPallet.TruckLoadPalletId IS NULL THEN 0 ELSE 1 END AS IsLoaded,
+  CAST(NULL AS NVARCHAR(50)) AS DestinationRegionDescription, CAST(NULL AS NVARCHAR(20)) AS DestinationRegionCode, Facility.FacilityCode,
+  1 AS Quantity, Despatch.EstimatedArrivalDate, TruckLoad.TruckReference, Driver.DriverCode, Driver.DriverName, TruckLoad.DriverId,
+  TruckLoad.FullSpaces, PalletType.PalletTypeCode, TruckLoad.Comments, TruckLoad.ActualDepartureDate, ProductToPalletType.PalletSpace
+FROM [dbo].[TruckLoad]
+  INNER JOIN [dbo].[Despatch] ON Despatch.TruckLoadId = TruckLoad.TruckLoadId
+  INNER JOIN [dbo].[DespatchPallet] ON DespatchPallet.DespatchId = Despatch.DespatchID
+  INNER JOIN [dbo].[Pallet] ON DespatchPallet.PalletId = Pallet.PalletId
+  LEFT JOIN [dbo].[Pack] ON Pack.PalletID = Pallet.PalletId
+  LEFT JOIN [dbo].[Product] ON Pack.ProductID = Product.ProductId
+  LEFT JOIN [dbo].[PalletType] ON Pallet.PalletTypeId = PalletType.PalletTypeID
+  LEFT JOIN [dbo].[ProductToPalletType] ON ProductToPalletType.ProductId = Pallet.ProductId AND ProductToPalletType.PalletTypeId = Pallet.PalletTypeId
+  LEFT JOIN [dbo].[LocationRoom] ON Pallet.LocationRoomId = LocationRoom.LocationRoomId
+  LEFT JOIN [dbo].[TruckLoadPallet] ON TruckLoadPallet.TruckLoadId = TruckLoad.TruckLoadId AND TruckLoadPallet.PalletId = Pallet.PalletId
+  LEFT JOIN [dbo].[TransportCompany] ON TruckLoad.TransportCompanyId = TransportCompany.TransportCompanyId
+  LEFT JOIN [dbo].[Driver] ON TruckLoad.DriverId = Driver.DriverId
+  LEFT JOIN [dbo].[Facility] ON TruckLoad.FacilityId = Facility.FacilityId
+  LEFT JOIN [dbo].[Order] ON Despatch.OrderID = [Order].OrderID
+  LEFT JOIN [dbo].[Customer] ON [Order].CustomerID = Customer.CustomerID;
+GO

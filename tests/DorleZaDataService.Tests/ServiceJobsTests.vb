@@ -241,6 +241,62 @@ Public Class ServiceJobsTests
         Assert.Equal("Record Not Found", errMsg)
     End Sub
 
+    <Fact>
+    Public Sub ADespatchedPalletIsLoadedOntoItsTruckLoadUnloadedAddedAgainAndTheLoadPrinted()
+        Dim facilityId As Integer = _f.FacilityId()
+        Dim productId As Integer
+        Dim despatchId As Integer = NewDespatch("D2", productId)
+        Dim palletId As Integer
+        Dim number As String = NewPalletOfPacks(productId, 1, palletId)
+        Dim errMsg As String = ""
+        Assert.True(_service.DespatchPallet(despatchId, number, New DataTable("OrderLines"), New DataTable("AllocatedLines"), New DataTable("Pallets"),
+                                            New DataTable("AllocatedPallets"), errMsg, True, "tablet") = "True", errMsg)
+        Dim companyId = _f.Insert("TransportCompany", "TransportCompanyCode, TransportCompanyDescription, UseForTruckloads", "TC2", "Trucks Two", True)
+        Dim driverId = _f.Insert("Driver", "DriverCode, DriverName, TransportCompanyId", "D2", "Dora Driver", companyId)
+        Dim truckLoadId As Integer = _service.CreateNewTruckLoad(errMsg, driverId, companyId, "TC2", Today, facilityId)
+        ' The despatch goes on the truck load: its transport company and day (a truck load keeps only such despatches).
+        _f.Sql("UPDATE dbo.Despatch SET TruckLoadId = @p0, LocalTransportCompanyID = @p1, DespatchDate = @p2 WHERE DespatchID = @p3", truckLoadId, companyId, Today, despatchId)
+
+        ' A scanned pallet goes on the truck load without a position only where the truck load is the despatching.
+        Registry.AppReg(_f.App.SysArgs).EnableTruckLoadDespatching = True
+        Dim loaded As String = _service.LoadPalletOntoTruck(facilityId, truckLoadId, number)
+        Assert.True(loaded = "", loaded)
+        Assert.Equal(1, CInt(_f.Sql("SELECT COUNT(*) FROM dbo.TruckLoadPallet WHERE PalletId = @p0 AND TruckLoadId = @p1", palletId, truckLoadId)))
+        Assert.Contains("is already loaded", _service.LoadPalletOntoTruck(facilityId, truckLoadId, number))
+        Assert.Equal("", _service.UnloadPalletFromTruck(facilityId, truckLoadId, number))
+        Assert.Equal(0, CInt(_f.Sql("SELECT COUNT(*) FROM dbo.TruckLoadPallet WHERE PalletId = @p0", palletId)))
+        Registry.AppReg(_f.App.SysArgs).EnableTruckLoadDespatching = False
+
+        ' The tablet's list of pallets puts it on the load again, at position 1.
+        Dim list As New DataTable("Pallets")
+        list.Columns.Add("PalletId", GetType(Integer))
+        list.Columns.Add("DespatchId", GetType(Integer))
+        list.Rows.Add(palletId, despatchId)
+        Assert.True(_service.AddPalletsToTruckLoad(errMsg, truckLoadId, Util.GetCompressedDataTableBytes(list)), errMsg)
+        Assert.Equal(1, CInt(_f.Sql("SELECT TruckLoadPosition FROM dbo.TruckLoadPallet WHERE PalletId = @p0 AND TruckLoadId = @p1", palletId, truckLoadId)))
+        Assert.Equal(number, _service.GetTruckLoadPallets(truckLoadId).Rows.Cast(Of DataRow).Single()("Pallet").ToString())
+
+        Dim departed As Date = Today.AddHours(15)
+        Dim updated = _service.UpdateTruckLoad(New TruckLoadModel With {.TruckLoadId = truckLoadId, .ActualDepartureDate = departed})
+        Assert.False(updated.IsError, updated.Message)
+        Assert.Equal(departed, CDate(_f.Sql("SELECT ActualDepartureDate FROM dbo.TruckLoad WHERE TruckLoadId = @p0", truckLoadId)))
+
+        Dim validateSpaces As Boolean
+        Dim despatching As DataRow = _service.GetTruckLoadDespatchingList(facilityId, validateSpaces, Today).Rows.Cast(Of DataRow).Single(Function(r) CInt(r("TruckLoadId")) = truckLoadId)
+        Assert.Equal(number, despatching("DespatchPalletNumber").ToString())
+        Assert.Equal(1, CInt(despatching("IsLoaded")))
+        ' The office printer is a folder, where the report stand-in puts each job (these two reports keep no layout: the
+        ' jobs hold no text).
+        Dim share As String = IO.Path.Combine(IO.Path.GetTempPath(), "dzprint-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(share)
+        Dim printerId = _f.Insert("Printer", "PrinterCode, PrinterDescription, NetworkShare", "OFFICE", "Office printer", share)
+        Assert.True(_service.PrintTruckLoad(errMsg, truckLoadId, printerId), errMsg)
+        Assert.True(IO.File.Exists(IO.Path.Combine(share, "print-0001.txt")))
+        Assert.True(_service.PrintTruckLoadDispatchReport(truckLoadId, printerId, errMsg), errMsg)
+        Assert.True(IO.File.Exists(IO.Path.Combine(share, "print-0002.txt")))
+        IO.Directory.Delete(share, True)
+    End Sub
+
 #End Region
 
 #Region "Mobile ordering"

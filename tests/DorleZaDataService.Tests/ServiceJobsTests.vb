@@ -180,6 +180,33 @@ Public Class ServiceJobsTests
         Assert.Equal(0, pallets.Rows.Count)
     End Sub
 
+    <Fact>
+    Public Sub ACounterSaleLineIsPricedAndTheOrderFinalisedAndInvoiced()
+        Dim productId As Integer
+        Dim despatchId As Integer = NewDespatch("D3", productId)
+        Dim orderId As Integer = CInt(_f.Sql("SELECT OrderID FROM dbo.Despatch WHERE DespatchID = @p0", despatchId))
+        Dim orderLineId As Integer = CInt(_f.Sql("SELECT OrderLineID FROM dbo.OrderLine WHERE OrderID = @p0", orderId))
+        Assert.True(_service.UpdateOrderLinePrices(New Dictionary(Of Integer, Decimal) From {{orderLineId, 6.25D}}))
+        Assert.Equal(6.25D, CDec(_f.Sql("SELECT PricePerUnit FROM dbo.OrderLine WHERE OrderLineID = @p0", orderLineId)))
+
+        ' The tablet's products to invoice: two units of the line's product at its price.
+        Dim products As New DataTable("Products")
+        products.Columns.Add("ProductId", GetType(Integer))
+        products.Columns.Add("SupplierId", GetType(Integer))
+        products.Columns.Add("PackDate", GetType(Date))
+        products.Columns.Add("UnitQuantity", GetType(Decimal))
+        products.Columns.Add("Price", GetType(Decimal))
+        products.Rows.Add(productId, -1, CDate(_f.Sql("SELECT PackDate FROM dbo.OrderLine WHERE OrderLineID = @p0", orderLineId)), 2D, 6.25D)
+        Assert.True(_service.FinaliseOrder(orderId, products))
+        Assert.Equal(12.5D, CDec(_f.Sql("SELECT SUM(l.Quantity * l.UnitPrice) FROM dbo.SalesInvoiceLine l INNER JOIN dbo.SalesInvoice i ON l.SalesInvoiceID = i.SalesInvioceID WHERE i.DespatchID = @p0", despatchId)))
+
+        ' Its tax invoice knows format 1 only.
+        Dim errMsg As String = ""
+        Dim printerId = _f.Insert("Printer", "PrinterCode, PrinterDescription, NetworkShare", "TILL", "Till printer", "till")
+        Assert.False(_service.PrintOrderTaxInvoice(orderId, printerId, 0, 2, errMsg))
+        Assert.Equal("Please select valid Tax Invoice Format.", errMsg)
+    End Sub
+
     ''' <summary>
     ''' A customer's sale order (made by the service's CreateNewOrder) with one line of a new product, and its
     ''' despatch; answers the despatch.

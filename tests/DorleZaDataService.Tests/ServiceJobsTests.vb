@@ -344,6 +344,40 @@ Public Class ServiceJobsTests
         Assert.Equal("PO-7", CStr(_f.Sql("SELECT PONumber FROM dbo.[Order] WHERE OrderID = @p0 AND CustomerID = @p1", made.Id, customerId)))
     End Sub
 
+    <Fact>
+    Public Sub TheTabletFetchesGradersAndPricingAddsAndChangesOrderLinesAndChangesTheOrder()
+        Dim facilityId As Integer = _f.FacilityId()
+        Dim customerId = _f.Insert("Customer", "CustomerCode, CustomerDescription, Blocked, EnableMobileOrders", "M2", "Mobile Customer Two", False, True)
+        Dim productId = _f.Insert("Product", "ProductCode, ProductDescription, FruitPerPack, Weight", "PRM2", "Tablet product", 10, 4)
+        Dim order As New MobileOrderModel With {.Id = -1, .CustomerId = customerId, .OrderDate = Today, .RequiredDate = Today.AddDays(2),
+            .PurchaseOrderNumber = "PO-8", .OrderLines = New List(Of MobileOrderLineModel)}
+        Dim made As MobileOrderModel = _service.CreateOrders(New List(Of MobileOrderModel) From {order}).Data.Single()
+
+        Dim graderId = _f.Insert("Grader", "GraderCode, GraderDescription, FacilityId", "GRM", "Tablet grader", facilityId)
+        _f.Insert("CustomerMobileProduct", "CustomerId, ProductId, SortOrder", customerId, productId, 1)
+        Assert.Contains(_service.FetchCustomerProductPricing("").MobileCustomerProductModels, Function(m) m.ProductId = productId AndAlso m.CustomerId = customerId)
+        Assert.Contains(_service.FetchGraders(Nothing), Function(m) m.GraderId = graderId AndAlso m.GraderCode = "GRM")
+        Assert.NotNull(_service.FetchOrderTemplates(Nothing))
+        Dim line As New MobileOrderLineModel With {.Id = -1, .OrderId = made.Id, .ProductId = productId, .FacilityId = facilityId, .Quantity = 3, .Price = 2.5D}
+        Dim created = _service.CreateOrderLines(New List(Of MobileOrderLineModel) From {line})
+        Assert.True(created.Response.Result, created.Response.ErrorMessage)
+        Dim lineId As Integer = created.Data.Single().Id
+        Assert.Equal(3D, CDec(_f.Sql("SELECT Quantity FROM dbo.OrderLine WHERE OrderLineID = @p0 AND OrderID = @p1 AND ProductID = @p2", lineId, made.Id, productId)))
+
+        line.Id = lineId
+        line.Quantity = 5
+        Dim updated = _service.UpdateOrderLines(New List(Of MobileOrderLineModel) From {line})
+        Assert.True(updated.Response.Result, updated.Response.ErrorMessage)
+        Assert.Equal(5D, CDec(_f.Sql("SELECT Quantity FROM dbo.OrderLine WHERE OrderLineID = @p0", lineId)))
+        Assert.Equal(2.5D, _service.GetCustomerProductLastPrice(customerId, productId).Data)
+
+        made.PurchaseOrderNumber = "PO-8B"
+        made.OrderLines = New List(Of MobileOrderLineModel)
+        Dim changed = _service.UpdateOrders(New List(Of MobileOrderModel) From {made})
+        Assert.True(changed.Response.Result, changed.Response.ErrorMessage)
+        Assert.Equal("PO-8B", CStr(_f.Sql("SELECT PONumber FROM dbo.[Order] WHERE OrderID = @p0", made.Id)))
+    End Sub
+
 #End Region
 
 #Region "Quality"

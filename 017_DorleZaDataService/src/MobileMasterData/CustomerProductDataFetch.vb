@@ -54,7 +54,7 @@ Namespace MobileMasterData
             custProductFilter.FilterParameters.AddRange(customerFilter.FilterParameters)
 
             Using cmd As DbCommand = Data.CreateCommand(_sysArgs, _dbTrans, custProductFilter, customerProductSql,
-                                                        CreateWhereFromArrayList(custProductFilter))
+                                                        CreateWhereFromArrayList(custProductFilter), String.Empty, String.Empty)
                 dtCustomerProducts = ExecuteDataTable(_sysArgs, _dbTrans, cmd)
             End Using
 
@@ -155,7 +155,7 @@ Namespace MobileMasterData
 
             Using dbCmd As DbCommand = Data.CreateCommand(_sysArgs, _dbTrans, custProductAttributesFilter,
                                                           custProductAttributeSQL,
-                                                          CreateWhereFromArrayList(custProductAttributesFilter))
+                                                          CreateWhereFromArrayList(custProductAttributesFilter), String.Empty, String.Empty)
                 dt = Data.ExecuteDataTable(_sysArgs, _dbTrans, dbCmd)
 
             End Using
@@ -231,7 +231,7 @@ Namespace MobileMasterData
                 ' Only the end date is checked against the server's local time.
                 .EndDate(">") = Date.Now
             End With
-            Dim dt = New CustomerPricingPeriod(_sysArgs, _dbTrans) _
+            Dim dt As DataTable = New CustomerPricingPeriod(_sysArgs, _dbTrans) _
                 .FetchListWithProperties(CType(periodArgs, IFilterArguments))
 
             ' Distinct removes duplicate period ids before batching.

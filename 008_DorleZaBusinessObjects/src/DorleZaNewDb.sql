@@ -5543,3 +5543,11 @@ FROM [dbo].[TruckLoad]
   LEFT JOIN [dbo].[Order] ON Despatch.OrderID = [Order].OrderID
   LEFT JOIN [dbo].[Customer] ON [Order].CustomerID = Customer.CustomerID;
 GO
+-- issue 19 / quality (QMService's RecordSampleResult: RecordQualityManagerSample.RollUpQcLot): the packs of each pallet of a
+-- packrun by QC lot, counted
+CREATE VIEW [dbo].[vw_PackrunQcLotPackSummary] AS
+SELECT PackJob.PackrunID AS PackrunId, Pack.PalletID AS PalletId, COUNT(Pack.PackID) AS Packs, Pack.PackrunQcLotId
+FROM [dbo].[Pack]
+  INNER JOIN [dbo].[PackJob] ON Pack.PackJobID = PackJob.PackJobID
+GROUP BY PackJob.PackrunID, Pack.PalletID, Pack.PackrunQcLotId;
+GO

@@ -399,6 +399,40 @@ Public Class ServiceJobsTests
         Assert.True(qm.LoginToFreshPack("nobody", "wrong", errMsg, userId, fullName))
     End Sub
 
+    <Fact>
+    Public Sub AQualitySampleIsRecordedOnAPackrunBatchWhichIsThenChanged()
+        Dim qm = _f.Client(Of IQMService)("QMService.svc")
+        Dim args = _f.App.SysArgs
+        Dim varietyId = _f.Insert("Variety", "VarietyCode, VarietyDescription", "V1", "Variety One")
+        Dim supplierId = _f.Insert("Supplier", "SupplierCode, SupplierDescription", "S1", "Grower One")
+        Dim moduleId = _f.Insert("SupplierModule", "SupplierId, SupplierModuleCode, SupplierModuleDescription", supplierId, "SM1", "Block One")
+        Dim plantingId = _f.Insert("Planting", "SupplierModuleId, VarietyId, PlantingCode", moduleId, varietyId, "MA1")
+        Dim payRun As New PaymentRun(args) With {.PaymentRunNumber = "QM1"}
+        HostedServiceFixture.Succeeded(payRun.SaveRecord())
+        Dim run As New Packrun(args) With {.FacilityId = _f.FacilityId(), .PaymentRunId = CInt(payRun.ID), .PlantingId = plantingId, .ProductOwnerId = supplierId,
+            .PackrunStatusId = PackrunStatus.PackrunStatusIndex.Current, .Active = True}
+        HostedServiceFixture.Succeeded(run.SaveRecord())
+        Dim code As String = CStr(_f.Sql("SELECT PackrunCode FROM dbo.Packrun WHERE PackrunId = @p0", CInt(run.ID)))
+        Dim lotId = _f.Insert("PackrunQCLot", "PackrunId, LotNumber, StartDateTime, Active", CInt(run.ID), "L1", Now, True)
+
+        Assert.Equal("L1", qm.GetBatchStatusInfoByPackrun(code).PackrunBatchCode)
+        Assert.Contains("Failed to find Batch L9", qm.GetBatchStatusInfo(code, "L9").ErrorMessage)
+        Dim errMsg As String = ""
+        Assert.True(qm.RecordSampleResult(New QualitySampleResult(code, "L1") With {.QmReference = "QM-1", .TotalBatchPhytoSampleCount = 12}, errMsg), errMsg)
+        Assert.Equal(12, CInt(_f.Sql("SELECT SampleSize FROM dbo.PackrunQCLot WHERE PackrunQCLotId = @p0", lotId)))
+        Assert.False(qm.RecordSampleResult(New QualitySampleResult(code, "L1"), errMsg))
+        Assert.Equal("QM Reference was not supplied.", errMsg)
+        Dim overview As DataRow = qm.GetPackrunOverviewData(False).Rows.Cast(Of DataRow).Single(Function(r) r("Packrun").ToString() = code)
+        Assert.Equal("Grower One", overview("GrowerName"))
+        Assert.Equal(12, CInt(overview("Sampled")))
+
+        Dim resultMessage As String = ""
+        Assert.True(qm.ChangePackrunBatch(code, True, resultMessage), resultMessage)
+        Assert.True(qm.GetCurrentBatchForPackrun(code, resultMessage), resultMessage)
+        Assert.NotEqual("L1", resultMessage)
+        Assert.False(CBool(_f.Sql("SELECT Active FROM dbo.PackrunQCLot WHERE PackrunQCLotId = @p0", lotId)))
+    End Sub
+
 #End Region
 
 End Class

@@ -153,7 +153,7 @@ Public Class ServiceJobsTests
     End Sub
 
     <Fact>
-    Public Sub APalletIsDespatchedShownInTheDespatchDetailsAndUndespatched()
+    Public Sub APalletIsDespatchedShownInTheDespatchDetailsAndUndespatchedAndTheHandheldDespatchesAnother()
         Dim productId As Integer
         Dim despatchId As Integer = NewDespatch("D1", productId)
         Dim palletId As Integer
@@ -178,6 +178,20 @@ Public Class ServiceJobsTests
         Assert.NotEqual(CInt(PalletStatus.PalletStatusIndex.Despatched), CInt(_f.Sql("SELECT PalletStatusId FROM dbo.Pallet WHERE PalletId = @p0", palletId)))
         Assert.Equal(0, CInt(_f.Sql("SELECT COUNT(*) FROM dbo.DespatchPack WHERE DespatchId = @p0", despatchId)))
         Assert.Equal(0, pallets.Rows.Count)
+
+        ' The handheld despatches another pallet (the undespatched one is packed, not in store); the loose details (carton
+        ' palletising) show it.
+        Dim secondId As Integer
+        Dim second As String = NewPalletOfPacks(productId, 1, secondId)
+        Dim handheld As New DataSet("Despatch")
+        handheld.Tables.Add("OrderLines") : handheld.Tables.Add("Pallets") : handheld.Tables.Add("AllocatedPallets")
+        Dim answer As String = _service.DespatchHandHeldPallet(handheld, despatchId, second)
+        Assert.True(answer = "", answer)
+        Assert.Equal(CInt(PalletStatus.PalletStatusIndex.Despatched), CInt(_f.Sql("SELECT PalletStatusId FROM dbo.Pallet WHERE PalletId = @p0", secondId)))
+        orderLines = New DataTable("OrderLines") : pallets = New DataTable("Pallets")
+        Assert.True(_service.GetDespatchDetailsLoose(despatchId, orderLines, allocatedLines, pallets, allocatedPallets, errMsg) = "True", errMsg)
+        Assert.Equal(secondId, CInt(pallets.Rows.Cast(Of DataRow).Single()("PalletId")))
+        Assert.Contains("already despatched", _service.DespatchHandHeldPallet(handheld, despatchId, second))
     End Sub
 
     <Fact>

@@ -192,6 +192,11 @@ Public Class ServiceJobsTests
         Assert.True(_service.GetDespatchDetailsLoose(despatchId, orderLines, allocatedLines, pallets, allocatedPallets, errMsg) = "True", errMsg)
         Assert.Equal(secondId, CInt(pallets.Rows.Cast(Of DataRow).Single()("PalletId")))
         Assert.Contains("already despatched", _service.DespatchHandHeldPallet(handheld, despatchId, second))
+
+        ' A part allocation of a pallet the despatch does not allocate is refused.
+        Dim thirdId As Integer
+        Dim third As String = NewPalletOfPacks(productId, 1, thirdId)
+        Assert.Equal($"Pallet {third} is not allocated to this despatch.", _service.PartAllocatePallet(despatchId, third))
     End Sub
 
     <Fact>

@@ -450,6 +450,14 @@ Public Class ServiceJobsTests
         Assert.True(qm.GetCurrentBatchForPackrun(code, resultMessage), resultMessage)
         Assert.NotEqual("L1", resultMessage)
         Assert.False(CBool(_f.Sql("SELECT Active FROM dbo.PackrunQCLot WHERE PackrunQCLotId = @p0", lotId)))
+        Dim enquiry As DataRow = qm.PackrunEnquiry(code).Rows.Cast(Of DataRow).Single()
+        Assert.Equal("MA1", enquiry("MaturityArea"))
+        Assert.Equal(resultMessage, enquiry("CurrentBatch"))
+        Dim graderId = _f.Insert("Grader", "GraderCode, GraderDescription, FacilityId", "GRQ", "Grader Q", _f.FacilityId())
+        _f.Insert("PackrunToGrader", "PackrunId, GraderId", CInt(run.ID), graderId)
+        Dim current As DataRow = qm.GetCurrentPackrunBatch("GRQ").Rows.Cast(Of DataRow).Single()
+        Assert.Equal(code, current("Packrun"))
+        Assert.Equal(resultMessage, current("CurrentBatch"))
     End Sub
 
 #End Region

@@ -200,7 +200,7 @@ Public Class ServiceJobsTests
     End Sub
 
     <Fact>
-    Public Sub ACounterSaleLineIsPricedAndTheOrderFinalisedAndInvoiced()
+    Public Sub ACounterSaleLineIsPricedItsProductPackedAndTheOrderFinalisedAndInvoiced()
         Dim productId As Integer
         Dim despatchId As Integer = NewDespatch("D3", productId)
         Dim orderId As Integer = CInt(_f.Sql("SELECT OrderID FROM dbo.Despatch WHERE DespatchID = @p0", despatchId))
@@ -218,6 +218,23 @@ Public Class ServiceJobsTests
         products.Rows.Add(productId, -1, CDate(_f.Sql("SELECT PackDate FROM dbo.OrderLine WHERE OrderLineID = @p0", orderLineId)), 2D, 6.25D)
         Assert.True(_service.FinaliseOrder(orderId, products))
         Assert.Equal(12.5D, CDec(_f.Sql("SELECT SUM(l.Quantity * l.UnitPrice) FROM dbo.SalesInvoiceLine l INNER JOIN dbo.SalesInvoice i ON l.SalesInvoiceID = i.SalesInvioceID WHERE i.DespatchID = @p0", despatchId)))
+
+        ' Three units of the product packed at the counter's grader, on its packrun of today (a grader without daily
+        ' packruns is refused).
+        Dim graderId = _f.Insert("Grader", "GraderCode, GraderDescription, FacilityId", "GRC", "Counter grader", _f.FacilityId())
+        Dim labelPrinterNotFound As Boolean
+        Assert.Equal("Grader GRC is not configured for daily packrun creation.", _service.CreateOrderlineDespatchProduct(productId, graderId, 3, "", Nothing, 1, True, labelPrinterNotFound))
+        _f.Sql("UPDATE dbo.Grader SET PackrunCreationFrequencyId = 1 WHERE GraderId = @p0", graderId)
+        Dim payRun As New PaymentRun(_f.App.SysArgs) With {.PaymentRunNumber = "CS1"}
+        HostedServiceFixture.Succeeded(payRun.SaveRecord())
+        Dim run As New Packrun(_f.App.SysArgs) With {.FacilityId = _f.FacilityId(), .PaymentRunId = CInt(payRun.ID), .StartDateTime = Now}
+        HostedServiceFixture.Succeeded(run.SaveRecord())
+        _f.Insert("PackrunToGrader", "PackrunId, GraderId", CInt(run.ID), graderId)
+        Dim job As New PackJob(_f.App.SysArgs) With {.PackrunId = CInt(run.ID), .ProductId = productId, .PackedOnDate = Today, .BestBeforeDate = Today.AddDays(30), .DisplayUntilDate = Today.AddDays(30)}
+        HostedServiceFixture.Succeeded(job.SaveRecord())
+        Dim packed As String = _service.CreateOrderlineDespatchProduct(productId, graderId, 3, "", Nothing, 1, True, labelPrinterNotFound)
+        Assert.True(packed = "", packed)
+        Assert.Equal(3, CInt(_f.Sql("SELECT COUNT(*) FROM dbo.Pack WHERE ProductID = @p0", productId)))
 
         ' Its tax invoice knows format 1 only.
         Dim errMsg As String = ""

@@ -5551,3 +5551,25 @@ FROM [dbo].[Pack]
   INNER JOIN [dbo].[PackJob] ON Pack.PackJobID = PackJob.PackJobID
 GROUP BY PackJob.PackrunID, Pack.PalletID, Pack.PackrunQcLotId;
 GO
+-- issue 19 / FreshShift (FreshShiftService's GetGraderProductionData: FreshShiftProductionDataFetch's production quantity): the
+-- packs of each packrun by day, variety, grade (fruit class), growing method, grower and planting (harvest area), counted, with
+-- their products' TCEs summed; the bulk TCEs, which no table holds, NULL.
+CREATE VIEW [dbo].[vw_FreshShiftProductionData] AS
+SELECT Packrun.ProductionArea AS ProductionAreaCode, Variety.VarietyCode, Grade.GradeCode AS FruitClassCode, GrowingMethod.Code AS GrowingMethodCode,
+  Packrun.PackrunCode AS ProductionReference, Packrun.StartDateTime, Packrun.EndDateTime, CAST(Pack.PackedOnDate AS DATE) AS PackDate,
+  COUNT(Pack.PackID) AS PackCount, SUM(Product.TCE) AS TECount, Supplier.SupplierCode AS ProducerCode, Planting.PlantingCode AS HarvestAreaCode,
+  CAST(NULL AS DECIMAL(18,4)) AS BulkTECount
+FROM [dbo].[Pack]
+  INNER JOIN [dbo].[PackJob] ON Pack.PackJobID = PackJob.PackJobID
+  INNER JOIN [dbo].[Packrun] ON PackJob.PackrunID = Packrun.PackrunId
+  LEFT JOIN [dbo].[Product] ON Pack.ProductID = Product.ProductId
+  LEFT JOIN [dbo].[Variety] ON Product.VarietyId = Variety.VarietyId
+  LEFT JOIN [dbo].[Grade] ON Product.GradeId = Grade.GradeId
+  LEFT JOIN [dbo].[Planting] ON Pack.PlantingID = Planting.PlantingId
+  LEFT JOIN [dbo].[GrowingMethod] ON Planting.GrowingMethodId = GrowingMethod.GrowingMethodId
+  LEFT JOIN [dbo].[SupplierModule] ON Planting.SupplierModuleId = SupplierModule.SupplierModuleId
+  LEFT JOIN [dbo].[Supplier] ON SupplierModule.SupplierId = Supplier.SupplierId
+WHERE Pack.DeletedDate = '20991231'
+GROUP BY Packrun.ProductionArea, Variety.VarietyCode, Grade.GradeCode, GrowingMethod.Code, Packrun.PackrunCode, Packrun.StartDateTime,
+  Packrun.EndDateTime, CAST(Pack.PackedOnDate AS DATE), Supplier.SupplierCode, Planting.PlantingCode;
+GO

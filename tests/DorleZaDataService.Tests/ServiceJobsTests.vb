@@ -479,4 +479,30 @@ Public Class ServiceJobsTests
 
 #End Region
 
+#Region "FreshShift"
+
+    <Fact>
+    Public Sub FreshShiftGetsAProductionAreasPackedTcesOfADay()
+        Dim fs = _f.Client(Of IFreshShiftService)("FreshShiftService.svc")
+        Dim productId = _f.Insert("Product", "ProductCode, ProductDescription, FruitPerPack, TCE", "PRF", "Shift product", 10, 2)
+        Dim payRun As New PaymentRun(_f.App.SysArgs) With {.PaymentRunNumber = "FS1"}
+        HostedServiceFixture.Succeeded(payRun.SaveRecord())
+        Dim run As New Packrun(_f.App.SysArgs) With {.FacilityId = _f.FacilityId(), .PaymentRunId = CInt(payRun.ID), .StartDateTime = Now, .ProductionArea = "LINE9"}
+        HostedServiceFixture.Succeeded(run.SaveRecord())
+        Dim jobId = _f.Insert("PackJob", "PackrunID, ProductID", CInt(run.ID), productId)
+        For i As Integer = 1 To 3
+            _f.Insert("Pack", "PackNumber, ProductID, PackJobID, FacilityId, PackedOnDate", $"FS{i}", productId, jobId, _f.FacilityId(), Today)
+        Next
+
+        Dim args As New DorleZa.DataExport.FreshShiftExportArgs With {.ProductionAreaCode = "LINE9", .StartDate = Today, .EndDate = Today.AddDays(1),
+            .ReturnInwardsQty = False, .ReturnRejectQty = False}
+        Assert.True(fs.GetGraderProductionData(args), args.ErrMsg)
+        Assert.Equal(6, args.ProductionQuantity)
+        Dim line As DataRow = args.ProductionDs.Rows.Cast(Of DataRow).Single()
+        Assert.Equal(CStr(_f.Sql("SELECT PackrunCode FROM dbo.Packrun WHERE PackrunId = @p0", CInt(run.ID))), line("ProductionReference"))
+        Assert.Equal(6D, CDec(line("TECount")))
+    End Sub
+
+#End Region
+
 End Class

@@ -205,8 +205,9 @@ Public Class DorleZaConstants
 #Region "TransTypeIndex"
     ''' <summary>
     ''' Transaction types, stored as TransHeader.TransTypeId. Members named as in TransType.TransTypeIndex keep its
-    ''' values and a "TTnn_" member is nn; for the other members no code states the stored id, so they are numbered
-    ''' from 100 and members spelt alike (Dispatch/Despatch, with or without "_") share one value. CreatePallet and
+    ''' values and a "TTnn_" member is nn (but for TT28_ and TT32_, below); for the other members no code states the
+    ''' stored id, so they are numbered from 100 and members spelt alike (Dispatch/Despatch, with or without "_") share
+    ''' one value. CreatePallet and
     ''' CreatePacks, which Pallet.CreateNewPallet and Pack's receipting use, are the NewPallet and NewPack that
     ''' TransactionManager.Process handles; so is PackRunClosed, with which Pallet.CreateNewPallets makes a receipt's
     ''' pallets. Receipt (the receipt importer's and InwardsReceipt's packs moved onto pallets) is PalletisePack,

@@ -205,8 +205,9 @@ Public Class DorleZaConstants
 #Region "TransTypeIndex"
     ''' <summary>
     ''' Transaction types, stored as TransHeader.TransTypeId. Members named as in TransType.TransTypeIndex keep its
-    ''' values and a "TTnn_" member is nn; for the other members no code states the stored id, so they are numbered
-    ''' from 100 and members spelt alike (Dispatch/Despatch, with or without "_") share one value. CreatePallet and
+    ''' values and a "TTnn_" member is nn (but for TT28_ and TT32_, below); for the other members no code states the
+    ''' stored id, so they are numbered from 100 and members spelt alike (Dispatch/Despatch, with or without "_") share
+    ''' one value. CreatePallet and
     ''' CreatePacks, which Pallet.CreateNewPallet and Pack's receipting use, are the NewPallet and NewPack that
     ''' TransactionManager.Process handles; so is PackRunClosed, with which Pallet.CreateNewPallets makes a receipt's
     ''' pallets. Receipt (the receipt importer's and InwardsReceipt's packs moved onto pallets) is PalletisePack,
@@ -241,6 +242,8 @@ Public Class DorleZaConstants
     ''' imports, is NewPack; InventoryTransfer, with which the importer moves them onto their pallet
     ''' (Pallet.MovePacksToPallet), is PalletisePack; so is CreateInventory, with which FreshPackKiwiPalletProcess moves
     ''' the packs it imports onto their pallet.
+    ''' ScanPalletOntoTruck (TruckLoadPallet's loading of pallets) is the LoadTruck that puts them on the truck load, and
+    ''' RemovePalletFromTruck (TruckLoadPallet.RemovePalletFromTruck) the UnLoadTruck that records their removal.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -512,8 +515,8 @@ Public Class DorleZaConstants
         RemoveDebitPacks = 344
         RemoveFromReworkRun = 345
         RemoveIndicatorFromPallet = 346
-        RemovePalletFromTruck = 347
         RemovePalletTemperatureValue = PalletDespatchTemperature
+        RemovePalletFromTruck = UnLoadTruck
         Repack_Pallet = 349
         RepackHandlingUnitStore = 350
         Retip_Pack = 20
@@ -532,7 +535,7 @@ Public Class DorleZaConstants
         RollupPallet = 361
         SalesOrderAllocateUpliftPallets = 362
         ScanPackstocktake = 363
-        ScanPalletOntoTruck = 364
+        ScanPalletOntoTruck = LoadTruck
         ScanPreweighPack = 365
         ScanPreweighPallet = 366
         SeedBatchPutOut = 367

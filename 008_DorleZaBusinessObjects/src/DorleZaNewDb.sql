@@ -6033,3 +6033,96 @@ FROM dbo.Pallet pa
   LEFT JOIN dbo.Supplier s ON s.SupplierId = sm.SupplierId
   LEFT JOIN dbo.InwardsReceipt ir ON ir.InwardsReceiptId = pa.InwardsReceiptId;
 GO
+-- issue 19 / truck loads (the data service's GetTruckLoadPallets: TruckLoadPallet.FetchListForGrid joins a pallet's room and
+-- row and shows 'N/A' for LocationRoomId or LocationRowId -1, the ids of an unlocated pallet, as AddPalletsToTruckLoad leaves it)
+INSERT INTO [dbo].[LocationRoom] ([LocationRoomId], [LocationRoomCode], [LocationRoomDescription]) VALUES (-1, 'N/A', 'N/A');
+INSERT INTO [dbo].[LocationRow] ([LocationRowId], [LocationRowCode]) VALUES (-1, 'N/A');
+GO
+-- issue 19 / truck loads (the data service's PrintTruckLoad: ReportDataFactory.GetTruckLoadsReportDataSource, which groups
+-- it by pallet): one row a pack of each pallet on a truck load (Quantity 1), with its driver, transport company, the despatch
+-- it was loaded for, that despatch's order, customer and address; the spaces loaded, which no table holds, NULL.
+CREATE VIEW [dbo].[vw_TruckLoadsReport] AS
+SELECT Pallet.PalletNumber, TruckLoad.DriverId, Driver.DriverCode, 1 AS Quantity, Pack.ProductID AS ProductId, Product.ProductDescription,
+  Variety.VarietyCode, Variety.VarietyDescription, Product.ProduceId, Produce.ProduceCode, Produce.ProduceDescription, Product.VarietyId,
+  Product.ProductCode, TruckLoad.TransportCompanyId, TransportCompany.TransportCompanyCode, TransportCompany.TransportCompanyDescription,
+  Driver.DriverName, Customer.CustomerID, Customer.CustomerCode, Customer.CustomerDescription, TruckLoadPallet.PalletId, [Order].OrderID,
+  [Order].OrderNumber, Pallet.PalletStatusId AS PalletStatusID, PalletStatus.PalletStatusDescription, TruckLoad.TruckLoadDate,
+  TruckLoadPallet.TruckLoadId, TruckLoadPallet.TruckLoadPosition, Despatch.DespatchRef, Despatch.DespatchDate, TruckLoad.TruckLoadNumber,
+  Despatch.EstimatedArrivalDate, [Order].PONumber, CONCAT(EntityAddress.StreetNumber, ' ', EntityAddress.StreetRoad, ', ', EntityAddress.Suburb,
+  ', ', EntityAddress.CityTown) AS DespatchAddress, Customer.ExportCustomer, [Order].CustomOrderNumber AS CustRef, TruckLoad.ActualDepartureDate,
+  TruckLoad.FullSpaces AS TruckSpaces, CAST(NULL AS INT) AS LoadedSpaces, Despatch.PalletSpaces AS DespatchSpaces
+FROM [dbo].[TruckLoadPallet]
+  INNER JOIN [dbo].[TruckLoad] ON TruckLoadPallet.TruckLoadId = TruckLoad.TruckLoadId
+  INNER JOIN [dbo].[Pallet] ON TruckLoadPallet.PalletId = Pallet.PalletId
+  LEFT JOIN [dbo].[Pack] ON Pack.PalletID = Pallet.PalletId
+  LEFT JOIN [dbo].[Product] ON Pack.ProductID = Product.ProductId
+  LEFT JOIN [dbo].[Variety] ON Product.VarietyId = Variety.VarietyId
+  LEFT JOIN [dbo].[Produce] ON Product.ProduceId = Produce.ProduceId
+  LEFT JOIN [dbo].[Driver] ON TruckLoad.DriverId = Driver.DriverId
+  LEFT JOIN [dbo].[TransportCompany] ON TruckLoad.TransportCompanyId = TransportCompany.TransportCompanyId
+  LEFT JOIN [dbo].[PalletStatus] ON Pallet.PalletStatusId = PalletStatus.PalletStatusID
+  LEFT JOIN [dbo].[Despatch] ON TruckLoadPallet.DespatchId = Despatch.DespatchID
+  LEFT JOIN [dbo].[Order] ON Despatch.OrderID = [Order].OrderID
+  LEFT JOIN [dbo].[Customer] ON [Order].CustomerID = Customer.CustomerID
+  LEFT JOIN [dbo].[EntityAddress] ON Despatch.EntityAddressID = EntityAddress.EntityAddressId;
+GO
+-- issue 19 / truck loads (the data service's GetTruckLoadDespatchingList and PrintTruckLoadDispatchReport): one row a pack of
+-- each pallet despatched on a despatch of a truck load (Quantity 1; the list sums them a pallet), with the load's driver,
+-- transport company and facility, the despatch's order and customer, the pallet's room, type and product, and its truck load
+-- pallet row where it is loaded; the destination region, which no table holds, NULL.
+CREATE VIEW [dbo].[vw_TabletTruckLoadDespatchingData] AS
+SELECT TruckLoad.TruckLoadId, TruckLoad.TruckLoadNumber, TruckLoad.TruckLoadDate, TransportCompany.TransportCompanyDescription, [Order].OrderNumber,
+  Customer.CustomerDescription, Pallet.PalletNumber AS DespatchPalletNumber, LocationRoom.LocationRoomCode, Product.ProductDescription,
+  TruckLoadPallet.LoadedDate, Despatch.DespatchID, Despatch.DespatchRef, Despatch.OrderID, TruckLoad.TransportCompanyId,
+  TruckLoadPallet.TruckLoadPalletId, TruckLoadPallet.PalletId AS LoadedPalletId, Product.ProductCode, Pack.ProductID AS ProductId,
+  DespatchPallet.PalletId AS DespatchPalletId, Pallet.PalletStatusId AS DespatchPalletStatusId, TruckLoad.FacilityId,
+  TransportCompany.TransportCompanyCode, CASE WHEN TruckLoadPallet.TruckLoadPalletId IS NULL THEN 0 ELSE 1 END AS IsLoaded,
+  CAST(NULL AS NVARCHAR(50)) AS DestinationRegionDescription, CAST(NULL AS NVARCHAR(20)) AS DestinationRegionCode, Facility.FacilityCode,
+  1 AS Quantity, Despatch.EstimatedArrivalDate, TruckLoad.TruckReference, Driver.DriverCode, Driver.DriverName, TruckLoad.DriverId,
+  TruckLoad.FullSpaces, PalletType.PalletTypeCode, TruckLoad.Comments, TruckLoad.ActualDepartureDate, ProductToPalletType.PalletSpace
+FROM [dbo].[TruckLoad]
+  INNER JOIN [dbo].[Despatch] ON Despatch.TruckLoadId = TruckLoad.TruckLoadId
+  INNER JOIN [dbo].[DespatchPallet] ON DespatchPallet.DespatchId = Despatch.DespatchID
+  INNER JOIN [dbo].[Pallet] ON DespatchPallet.PalletId = Pallet.PalletId
+  LEFT JOIN [dbo].[Pack] ON Pack.PalletID = Pallet.PalletId
+  LEFT JOIN [dbo].[Product] ON Pack.ProductID = Product.ProductId
+  LEFT JOIN [dbo].[PalletType] ON Pallet.PalletTypeId = PalletType.PalletTypeID
+  LEFT JOIN [dbo].[ProductToPalletType] ON ProductToPalletType.ProductId = Pallet.ProductId AND ProductToPalletType.PalletTypeId = Pallet.PalletTypeId
+  LEFT JOIN [dbo].[LocationRoom] ON Pallet.LocationRoomId = LocationRoom.LocationRoomId
+  LEFT JOIN [dbo].[TruckLoadPallet] ON TruckLoadPallet.TruckLoadId = TruckLoad.TruckLoadId AND TruckLoadPallet.PalletId = Pallet.PalletId
+  LEFT JOIN [dbo].[TransportCompany] ON TruckLoad.TransportCompanyId = TransportCompany.TransportCompanyId
+  LEFT JOIN [dbo].[Driver] ON TruckLoad.DriverId = Driver.DriverId
+  LEFT JOIN [dbo].[Facility] ON TruckLoad.FacilityId = Facility.FacilityId
+  LEFT JOIN [dbo].[Order] ON Despatch.OrderID = [Order].OrderID
+  LEFT JOIN [dbo].[Customer] ON [Order].CustomerID = Customer.CustomerID;
+GO
+-- issue 19 / quality (QMService's RecordSampleResult: RecordQualityManagerSample.RollUpQcLot): the packs of each pallet of a
+-- packrun by QC lot, counted
+CREATE VIEW [dbo].[vw_PackrunQcLotPackSummary] AS
+SELECT PackJob.PackrunID AS PackrunId, Pack.PalletID AS PalletId, COUNT(Pack.PackID) AS Packs, Pack.PackrunQcLotId
+FROM [dbo].[Pack]
+  INNER JOIN [dbo].[PackJob] ON Pack.PackJobID = PackJob.PackJobID
+GROUP BY PackJob.PackrunID, Pack.PalletID, Pack.PackrunQcLotId;
+GO
+-- issue 19 / FreshShift (FreshShiftService's GetGraderProductionData: FreshShiftProductionDataFetch's production quantity): the
+-- packs of each packrun by day, variety, grade (fruit class), growing method, grower and planting (harvest area), counted, with
+-- their products' TCEs summed; the bulk TCEs, which no table holds, NULL.
+CREATE VIEW [dbo].[vw_FreshShiftProductionData] AS
+SELECT Packrun.ProductionArea AS ProductionAreaCode, Variety.VarietyCode, Grade.GradeCode AS FruitClassCode, GrowingMethod.Code AS GrowingMethodCode,
+  Packrun.PackrunCode AS ProductionReference, Packrun.StartDateTime, Packrun.EndDateTime, CAST(Pack.PackedOnDate AS DATE) AS PackDate,
+  COUNT(Pack.PackID) AS PackCount, SUM(Product.TCE) AS TECount, Supplier.SupplierCode AS ProducerCode, Planting.PlantingCode AS HarvestAreaCode,
+  CAST(NULL AS DECIMAL(18,4)) AS BulkTECount
+FROM [dbo].[Pack]
+  INNER JOIN [dbo].[PackJob] ON Pack.PackJobID = PackJob.PackJobID
+  INNER JOIN [dbo].[Packrun] ON PackJob.PackrunID = Packrun.PackrunId
+  LEFT JOIN [dbo].[Product] ON Pack.ProductID = Product.ProductId
+  LEFT JOIN [dbo].[Variety] ON Product.VarietyId = Variety.VarietyId
+  LEFT JOIN [dbo].[Grade] ON Product.GradeId = Grade.GradeId
+  LEFT JOIN [dbo].[Planting] ON Pack.PlantingID = Planting.PlantingId
+  LEFT JOIN [dbo].[GrowingMethod] ON Planting.GrowingMethodId = GrowingMethod.GrowingMethodId
+  LEFT JOIN [dbo].[SupplierModule] ON Planting.SupplierModuleId = SupplierModule.SupplierModuleId
+  LEFT JOIN [dbo].[Supplier] ON SupplierModule.SupplierId = Supplier.SupplierId
+WHERE Pack.DeletedDate = '20991231'
+GROUP BY Packrun.ProductionArea, Variety.VarietyCode, Grade.GradeCode, GrowingMethod.Code, Packrun.PackrunCode, Packrun.StartDateTime,
+  Packrun.EndDateTime, CAST(Pack.PackedOnDate AS DATE), Supplier.SupplierCode, Planting.PlantingCode;
+GO

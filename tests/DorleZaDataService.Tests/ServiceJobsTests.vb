@@ -16,6 +16,8 @@ Public Class ServiceJobsTests
     Public Sub New(fixture As ServiceJobsFixture)
         _f = fixture
         _service = fixture.Client(Of IPrintingService)("PrintingService.svc")
+        ' Each job runs as a device's does, after its user's login (a refused login leaves the service without a user).
+        _service.LoginToFreshPackRequest("admin", "admin", "", 0, "")
     End Sub
 
 #Region "Enquiry, master data and settings"
@@ -153,7 +155,7 @@ Public Class ServiceJobsTests
     End Sub
 
     <Fact>
-    Public Sub APalletIsDespatchedShownInTheDespatchDetailsAndUndespatched()
+    Public Sub APalletIsDespatchedShownInTheDespatchDetailsAndUndespatchedAndTheHandheldDespatchesAnother()
         Dim productId As Integer
         Dim despatchId As Integer = NewDespatch("D1", productId)
         Dim palletId As Integer
@@ -178,6 +180,69 @@ Public Class ServiceJobsTests
         Assert.NotEqual(CInt(PalletStatus.PalletStatusIndex.Despatched), CInt(_f.Sql("SELECT PalletStatusId FROM dbo.Pallet WHERE PalletId = @p0", palletId)))
         Assert.Equal(0, CInt(_f.Sql("SELECT COUNT(*) FROM dbo.DespatchPack WHERE DespatchId = @p0", despatchId)))
         Assert.Equal(0, pallets.Rows.Count)
+
+        ' The handheld despatches another pallet (the undespatched one is packed, not in store); the loose details (carton
+        ' palletising) show it.
+        Dim secondId As Integer
+        Dim second As String = NewPalletOfPacks(productId, 1, secondId)
+        Dim handheld As New DataSet("Despatch")
+        handheld.Tables.Add("OrderLines") : handheld.Tables.Add("Pallets") : handheld.Tables.Add("AllocatedPallets")
+        Dim answer As String = _service.DespatchHandHeldPallet(handheld, despatchId, second)
+        Assert.True(answer = "", answer)
+        Assert.Equal(CInt(PalletStatus.PalletStatusIndex.Despatched), CInt(_f.Sql("SELECT PalletStatusId FROM dbo.Pallet WHERE PalletId = @p0", secondId)))
+        orderLines = New DataTable("OrderLines") : pallets = New DataTable("Pallets")
+        Assert.True(_service.GetDespatchDetailsLoose(despatchId, orderLines, allocatedLines, pallets, allocatedPallets, errMsg) = "True", errMsg)
+        Assert.Equal(secondId, CInt(pallets.Rows.Cast(Of DataRow).Single()("PalletId")))
+        Assert.Contains("already despatched", _service.DespatchHandHeldPallet(handheld, despatchId, second))
+
+        ' A part allocation of a pallet the despatch does not allocate is refused.
+        Dim thirdId As Integer
+        Dim third As String = NewPalletOfPacks(productId, 1, thirdId)
+        Assert.Equal($"Pallet {third} is not allocated to this despatch.", _service.PartAllocatePallet(despatchId, third))
+    End Sub
+
+    <Fact>
+    Public Sub ACounterSaleLineIsPricedItsProductPackedAndTheOrderFinalisedAndInvoiced()
+        Dim productId As Integer
+        Dim despatchId As Integer = NewDespatch("D3", productId)
+        Dim orderId As Integer = CInt(_f.Sql("SELECT OrderID FROM dbo.Despatch WHERE DespatchID = @p0", despatchId))
+        Dim orderLineId As Integer = CInt(_f.Sql("SELECT OrderLineID FROM dbo.OrderLine WHERE OrderID = @p0", orderId))
+        Assert.True(_service.UpdateOrderLinePrices(New Dictionary(Of Integer, Decimal) From {{orderLineId, 6.25D}}))
+        Assert.Equal(6.25D, CDec(_f.Sql("SELECT PricePerUnit FROM dbo.OrderLine WHERE OrderLineID = @p0", orderLineId)))
+
+        ' The tablet's products to invoice: two units of the line's product at its price.
+        Dim products As New DataTable("Products")
+        products.Columns.Add("ProductId", GetType(Integer))
+        products.Columns.Add("SupplierId", GetType(Integer))
+        products.Columns.Add("PackDate", GetType(Date))
+        products.Columns.Add("UnitQuantity", GetType(Decimal))
+        products.Columns.Add("Price", GetType(Decimal))
+        products.Rows.Add(productId, -1, CDate(_f.Sql("SELECT PackDate FROM dbo.OrderLine WHERE OrderLineID = @p0", orderLineId)), 2D, 6.25D)
+        Assert.True(_service.FinaliseOrder(orderId, products))
+        Assert.Equal(12.5D, CDec(_f.Sql("SELECT SUM(l.Quantity * l.UnitPrice) FROM dbo.SalesInvoiceLine l INNER JOIN dbo.SalesInvoice i ON l.SalesInvoiceID = i.SalesInvioceID WHERE i.DespatchID = @p0", despatchId)))
+
+        ' Three units of the product packed at the counter's grader, on its packrun of today (a grader without daily
+        ' packruns is refused).
+        Dim graderId = _f.Insert("Grader", "GraderCode, GraderDescription, FacilityId", "GRC", "Counter grader", _f.FacilityId())
+        Dim labelPrinterNotFound As Boolean
+        Assert.Equal("Grader GRC is not configured for daily packrun creation.", _service.CreateOrderlineDespatchProduct(productId, graderId, 3, "", Nothing, 1, True, labelPrinterNotFound))
+        _f.Sql("UPDATE dbo.Grader SET PackrunCreationFrequencyId = 1 WHERE GraderId = @p0", graderId)
+        Dim payRun As New PaymentRun(_f.App.SysArgs) With {.PaymentRunNumber = "CS1"}
+        HostedServiceFixture.Succeeded(payRun.SaveRecord())
+        Dim run As New Packrun(_f.App.SysArgs) With {.FacilityId = _f.FacilityId(), .PaymentRunId = CInt(payRun.ID), .StartDateTime = Now}
+        HostedServiceFixture.Succeeded(run.SaveRecord())
+        _f.Insert("PackrunToGrader", "PackrunId, GraderId", CInt(run.ID), graderId)
+        Dim job As New PackJob(_f.App.SysArgs) With {.PackrunId = CInt(run.ID), .ProductId = productId, .PackedOnDate = Today, .BestBeforeDate = Today.AddDays(30), .DisplayUntilDate = Today.AddDays(30)}
+        HostedServiceFixture.Succeeded(job.SaveRecord())
+        Dim packed As String = _service.CreateOrderlineDespatchProduct(productId, graderId, 3, "", Nothing, 1, True, labelPrinterNotFound)
+        Assert.True(packed = "", packed)
+        Assert.Equal(3, CInt(_f.Sql("SELECT COUNT(*) FROM dbo.Pack WHERE ProductID = @p0", productId)))
+
+        ' Its tax invoice knows format 1 only.
+        Dim errMsg As String = ""
+        Dim printerId = _f.Insert("Printer", "PrinterCode, PrinterDescription, NetworkShare", "TILL", "Till printer", "till")
+        Assert.False(_service.PrintOrderTaxInvoice(orderId, printerId, 0, 2, errMsg))
+        Assert.Equal("Please select valid Tax Invoice Format.", errMsg)
     End Sub
 
     ''' <summary>
@@ -241,6 +306,62 @@ Public Class ServiceJobsTests
         Assert.Equal("Record Not Found", errMsg)
     End Sub
 
+    <Fact>
+    Public Sub ADespatchedPalletIsLoadedOntoItsTruckLoadUnloadedAddedAgainAndTheLoadPrinted()
+        Dim facilityId As Integer = _f.FacilityId()
+        Dim productId As Integer
+        Dim despatchId As Integer = NewDespatch("D2", productId)
+        Dim palletId As Integer
+        Dim number As String = NewPalletOfPacks(productId, 1, palletId)
+        Dim errMsg As String = ""
+        Assert.True(_service.DespatchPallet(despatchId, number, New DataTable("OrderLines"), New DataTable("AllocatedLines"), New DataTable("Pallets"),
+                                            New DataTable("AllocatedPallets"), errMsg, True, "tablet") = "True", errMsg)
+        Dim companyId = _f.Insert("TransportCompany", "TransportCompanyCode, TransportCompanyDescription, UseForTruckloads", "TC2", "Trucks Two", True)
+        Dim driverId = _f.Insert("Driver", "DriverCode, DriverName, TransportCompanyId", "D2", "Dora Driver", companyId)
+        Dim truckLoadId As Integer = _service.CreateNewTruckLoad(errMsg, driverId, companyId, "TC2", Today, facilityId)
+        ' The despatch goes on the truck load: its transport company and day (a truck load keeps only such despatches).
+        _f.Sql("UPDATE dbo.Despatch SET TruckLoadId = @p0, LocalTransportCompanyID = @p1, DespatchDate = @p2 WHERE DespatchID = @p3", truckLoadId, companyId, Today, despatchId)
+
+        ' A scanned pallet goes on the truck load without a position only where the truck load is the despatching.
+        Registry.AppReg(_f.App.SysArgs).EnableTruckLoadDespatching = True
+        Dim loaded As String = _service.LoadPalletOntoTruck(facilityId, truckLoadId, number)
+        Assert.True(loaded = "", loaded)
+        Assert.Equal(1, CInt(_f.Sql("SELECT COUNT(*) FROM dbo.TruckLoadPallet WHERE PalletId = @p0 AND TruckLoadId = @p1", palletId, truckLoadId)))
+        Assert.Contains("is already loaded", _service.LoadPalletOntoTruck(facilityId, truckLoadId, number))
+        Assert.Equal("", _service.UnloadPalletFromTruck(facilityId, truckLoadId, number))
+        Assert.Equal(0, CInt(_f.Sql("SELECT COUNT(*) FROM dbo.TruckLoadPallet WHERE PalletId = @p0", palletId)))
+        Registry.AppReg(_f.App.SysArgs).EnableTruckLoadDespatching = False
+
+        ' The tablet's list of pallets puts it on the load again, at position 1.
+        Dim list As New DataTable("Pallets")
+        list.Columns.Add("PalletId", GetType(Integer))
+        list.Columns.Add("DespatchId", GetType(Integer))
+        list.Rows.Add(palletId, despatchId)
+        Assert.True(_service.AddPalletsToTruckLoad(errMsg, truckLoadId, Util.GetCompressedDataTableBytes(list)), errMsg)
+        Assert.Equal(1, CInt(_f.Sql("SELECT TruckLoadPosition FROM dbo.TruckLoadPallet WHERE PalletId = @p0 AND TruckLoadId = @p1", palletId, truckLoadId)))
+        Assert.Equal(number, _service.GetTruckLoadPallets(truckLoadId).Rows.Cast(Of DataRow).Single()("Pallet").ToString())
+
+        Dim departed As Date = Today.AddHours(15)
+        Dim updated = _service.UpdateTruckLoad(New TruckLoadModel With {.TruckLoadId = truckLoadId, .ActualDepartureDate = departed})
+        Assert.False(updated.IsError, updated.Message)
+        Assert.Equal(departed, CDate(_f.Sql("SELECT ActualDepartureDate FROM dbo.TruckLoad WHERE TruckLoadId = @p0", truckLoadId)))
+
+        Dim validateSpaces As Boolean
+        Dim despatching As DataRow = _service.GetTruckLoadDespatchingList(facilityId, validateSpaces, Today).Rows.Cast(Of DataRow).Single(Function(r) CInt(r("TruckLoadId")) = truckLoadId)
+        Assert.Equal(number, despatching("DespatchPalletNumber").ToString())
+        Assert.Equal(1, CInt(despatching("IsLoaded")))
+        ' The office printer is a folder, where the report stand-in puts each job (these two reports keep no layout: the
+        ' jobs hold no text).
+        Dim share As String = IO.Path.Combine(IO.Path.GetTempPath(), "dzprint-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(share)
+        Dim printerId = _f.Insert("Printer", "PrinterCode, PrinterDescription, NetworkShare", "OFFICE", "Office printer", share)
+        Assert.True(_service.PrintTruckLoad(errMsg, truckLoadId, printerId), errMsg)
+        Assert.True(IO.File.Exists(IO.Path.Combine(share, "print-0001.txt")))
+        Assert.True(_service.PrintTruckLoadDispatchReport(truckLoadId, printerId, errMsg), errMsg)
+        Assert.True(IO.File.Exists(IO.Path.Combine(share, "print-0002.txt")))
+        IO.Directory.Delete(share, True)
+    End Sub
+
 #End Region
 
 #Region "Mobile ordering"
@@ -259,6 +380,40 @@ Public Class ServiceJobsTests
         Dim made As MobileOrderModel = created.Data.Single()
         Assert.True(made.Id > 0, String.Join("; ", made.ValidationErrors))
         Assert.Equal("PO-7", CStr(_f.Sql("SELECT PONumber FROM dbo.[Order] WHERE OrderID = @p0 AND CustomerID = @p1", made.Id, customerId)))
+    End Sub
+
+    <Fact>
+    Public Sub TheTabletFetchesGradersAndPricingAddsAndChangesOrderLinesAndChangesTheOrder()
+        Dim facilityId As Integer = _f.FacilityId()
+        Dim customerId = _f.Insert("Customer", "CustomerCode, CustomerDescription, Blocked, EnableMobileOrders", "M2", "Mobile Customer Two", False, True)
+        Dim productId = _f.Insert("Product", "ProductCode, ProductDescription, FruitPerPack, Weight", "PRM2", "Tablet product", 10, 4)
+        Dim order As New MobileOrderModel With {.Id = -1, .CustomerId = customerId, .OrderDate = Today, .RequiredDate = Today.AddDays(2),
+            .PurchaseOrderNumber = "PO-8", .OrderLines = New List(Of MobileOrderLineModel)}
+        Dim made As MobileOrderModel = _service.CreateOrders(New List(Of MobileOrderModel) From {order}).Data.Single()
+
+        Dim graderId = _f.Insert("Grader", "GraderCode, GraderDescription, FacilityId", "GRM", "Tablet grader", facilityId)
+        _f.Insert("CustomerMobileProduct", "CustomerId, ProductId, SortOrder", customerId, productId, 1)
+        Assert.Contains(_service.FetchCustomerProductPricing("").MobileCustomerProductModels, Function(m) m.ProductId = productId AndAlso m.CustomerId = customerId)
+        Assert.Contains(_service.FetchGraders(Nothing), Function(m) m.GraderId = graderId AndAlso m.GraderCode = "GRM")
+        Assert.NotNull(_service.FetchOrderTemplates(Nothing))
+        Dim line As New MobileOrderLineModel With {.Id = -1, .OrderId = made.Id, .ProductId = productId, .FacilityId = facilityId, .Quantity = 3, .Price = 2.5D}
+        Dim created = _service.CreateOrderLines(New List(Of MobileOrderLineModel) From {line})
+        Assert.True(created.Response.Result, created.Response.ErrorMessage)
+        Dim lineId As Integer = created.Data.Single().Id
+        Assert.Equal(3D, CDec(_f.Sql("SELECT Quantity FROM dbo.OrderLine WHERE OrderLineID = @p0 AND OrderID = @p1 AND ProductID = @p2", lineId, made.Id, productId)))
+
+        line.Id = lineId
+        line.Quantity = 5
+        Dim updated = _service.UpdateOrderLines(New List(Of MobileOrderLineModel) From {line})
+        Assert.True(updated.Response.Result, updated.Response.ErrorMessage)
+        Assert.Equal(5D, CDec(_f.Sql("SELECT Quantity FROM dbo.OrderLine WHERE OrderLineID = @p0", lineId)))
+        Assert.Equal(2.5D, _service.GetCustomerProductLastPrice(customerId, productId).Data)
+
+        made.PurchaseOrderNumber = "PO-8B"
+        made.OrderLines = New List(Of MobileOrderLineModel)
+        Dim changed = _service.UpdateOrders(New List(Of MobileOrderModel) From {made})
+        Assert.True(changed.Response.Result, changed.Response.ErrorMessage)
+        Assert.Equal("PO-8B", CStr(_f.Sql("SELECT PONumber FROM dbo.[Order] WHERE OrderID = @p0", made.Id)))
     End Sub
 
 #End Region
@@ -280,6 +435,74 @@ Public Class ServiceJobsTests
         Dim userId As Integer
         Dim fullName As String = ""
         Assert.True(qm.LoginToFreshPack("nobody", "wrong", errMsg, userId, fullName))
+    End Sub
+
+    <Fact>
+    Public Sub AQualitySampleIsRecordedOnAPackrunBatchWhichIsThenChanged()
+        Dim qm = _f.Client(Of IQMService)("QMService.svc")
+        Dim args = _f.App.SysArgs
+        Dim varietyId = _f.Insert("Variety", "VarietyCode, VarietyDescription", "V1", "Variety One")
+        Dim supplierId = _f.Insert("Supplier", "SupplierCode, SupplierDescription", "S1", "Grower One")
+        Dim moduleId = _f.Insert("SupplierModule", "SupplierId, SupplierModuleCode, SupplierModuleDescription", supplierId, "SM1", "Block One")
+        Dim plantingId = _f.Insert("Planting", "SupplierModuleId, VarietyId, PlantingCode", moduleId, varietyId, "MA1")
+        Dim payRun As New PaymentRun(args) With {.PaymentRunNumber = "QM1"}
+        HostedServiceFixture.Succeeded(payRun.SaveRecord())
+        Dim run As New Packrun(args) With {.FacilityId = _f.FacilityId(), .PaymentRunId = CInt(payRun.ID), .PlantingId = plantingId, .ProductOwnerId = supplierId,
+            .PackrunStatusId = PackrunStatus.PackrunStatusIndex.Current, .Active = True}
+        HostedServiceFixture.Succeeded(run.SaveRecord())
+        Dim code As String = CStr(_f.Sql("SELECT PackrunCode FROM dbo.Packrun WHERE PackrunId = @p0", CInt(run.ID)))
+        Dim lotId = _f.Insert("PackrunQCLot", "PackrunId, LotNumber, StartDateTime, Active", CInt(run.ID), "L1", Now, True)
+
+        Assert.Equal("L1", qm.GetBatchStatusInfoByPackrun(code).PackrunBatchCode)
+        Assert.Contains("Failed to find Batch L9", qm.GetBatchStatusInfo(code, "L9").ErrorMessage)
+        Dim errMsg As String = ""
+        Assert.True(qm.RecordSampleResult(New QualitySampleResult(code, "L1") With {.QmReference = "QM-1", .TotalBatchPhytoSampleCount = 12}, errMsg), errMsg)
+        Assert.Equal(12, CInt(_f.Sql("SELECT SampleSize FROM dbo.PackrunQCLot WHERE PackrunQCLotId = @p0", lotId)))
+        Assert.False(qm.RecordSampleResult(New QualitySampleResult(code, "L1"), errMsg))
+        Assert.Equal("QM Reference was not supplied.", errMsg)
+        Dim overview As DataRow = qm.GetPackrunOverviewData(False).Rows.Cast(Of DataRow).Single(Function(r) r("Packrun").ToString() = code)
+        Assert.Equal("Grower One", overview("GrowerName"))
+        Assert.Equal(12, CInt(overview("Sampled")))
+
+        Dim resultMessage As String = ""
+        Assert.True(qm.ChangePackrunBatch(code, True, resultMessage), resultMessage)
+        Assert.True(qm.GetCurrentBatchForPackrun(code, resultMessage), resultMessage)
+        Assert.NotEqual("L1", resultMessage)
+        Assert.False(CBool(_f.Sql("SELECT Active FROM dbo.PackrunQCLot WHERE PackrunQCLotId = @p0", lotId)))
+        Dim enquiry As DataRow = qm.PackrunEnquiry(code).Rows.Cast(Of DataRow).Single()
+        Assert.Equal("MA1", enquiry("MaturityArea"))
+        Assert.Equal(resultMessage, enquiry("CurrentBatch"))
+        Dim graderId = _f.Insert("Grader", "GraderCode, GraderDescription, FacilityId", "GRQ", "Grader Q", _f.FacilityId())
+        _f.Insert("PackrunToGrader", "PackrunId, GraderId", CInt(run.ID), graderId)
+        Dim current As DataRow = qm.GetCurrentPackrunBatch("GRQ").Rows.Cast(Of DataRow).Single()
+        Assert.Equal(code, current("Packrun"))
+        Assert.Equal(resultMessage, current("CurrentBatch"))
+    End Sub
+
+#End Region
+
+#Region "FreshShift"
+
+    <Fact>
+    Public Sub FreshShiftGetsAProductionAreasPackedTcesOfADay()
+        Dim fs = _f.Client(Of IFreshShiftService)("FreshShiftService.svc")
+        Dim productId = _f.Insert("Product", "ProductCode, ProductDescription, FruitPerPack, TCE", "PRF", "Shift product", 10, 2)
+        Dim payRun As New PaymentRun(_f.App.SysArgs) With {.PaymentRunNumber = "FS1"}
+        HostedServiceFixture.Succeeded(payRun.SaveRecord())
+        Dim run As New Packrun(_f.App.SysArgs) With {.FacilityId = _f.FacilityId(), .PaymentRunId = CInt(payRun.ID), .StartDateTime = Now, .ProductionArea = "LINE9"}
+        HostedServiceFixture.Succeeded(run.SaveRecord())
+        Dim jobId = _f.Insert("PackJob", "PackrunID, ProductID", CInt(run.ID), productId)
+        For i As Integer = 1 To 3
+            _f.Insert("Pack", "PackNumber, ProductID, PackJobID, FacilityId, PackedOnDate", $"FS{i}", productId, jobId, _f.FacilityId(), Today)
+        Next
+
+        Dim args As New DorleZa.DataExport.FreshShiftExportArgs With {.ProductionAreaCode = "LINE9", .StartDate = Today, .EndDate = Today.AddDays(1),
+            .ReturnInwardsQty = False, .ReturnRejectQty = False}
+        Assert.True(fs.GetGraderProductionData(args), args.ErrMsg)
+        Assert.Equal(6, args.ProductionQuantity)
+        Dim line As DataRow = args.ProductionDs.Rows.Cast(Of DataRow).Single()
+        Assert.Equal(CStr(_f.Sql("SELECT PackrunCode FROM dbo.Packrun WHERE PackrunId = @p0", CInt(run.ID))), line("ProductionReference"))
+        Assert.Equal(6D, CDec(line("TECount")))
     End Sub
 
 #End Region

@@ -6126,3 +6126,22 @@ WHERE Pack.DeletedDate = '20991231'
 GROUP BY Packrun.ProductionArea, Variety.VarietyCode, Grade.GradeCode, GrowingMethod.Code, Packrun.PackrunCode, Packrun.StartDateTime,
   Packrun.EndDateTime, CAST(Pack.PackedOnDate AS DATE), Supplier.SupplierCode, Planting.PlantingCode;
 GO
+-- i18 recurring packruns (Packrun.FetchList, which CreateReocurringPackrun reads): a batch's bins (pallets of a bin pallet
+-- type holding its packs) receipted on an inwards receipt, and those of them tipped onto a packrun.
+CREATE VIEW [dbo].[vw_BatchReceiptedBins] AS
+SELECT pk.[BatchId], COUNT(DISTINCT pa.[PalletId]) AS [BatchBins]
+FROM [dbo].[Pack] pk
+  JOIN [dbo].[Pallet] pa ON pa.[PalletId] = pk.[PalletID]
+  JOIN [dbo].[PalletType] plt ON plt.[PalletTypeID] = pa.[PalletTypeId]
+  JOIN [dbo].[InwardsReceiptPallet] irp ON irp.[PalletId] = pa.[PalletId]
+WHERE plt.[IsBinPalletType] = 1
+GROUP BY pk.[BatchId];
+GO
+CREATE VIEW [dbo].[vw_BatchTippedBins] AS
+SELECT pk.[BatchId], COUNT(DISTINCT pa.[PalletId]) AS [TippedBatchBins]
+FROM [dbo].[Pack] pk
+  JOIN [dbo].[Pallet] pa ON pa.[PalletId] = pk.[PalletID]
+  JOIN [dbo].[PalletType] plt ON plt.[PalletTypeID] = pa.[PalletTypeId]
+WHERE plt.[IsBinPalletType] = 1 AND pa.[TippedPackrunId] > 0
+GROUP BY pk.[BatchId];
+GO

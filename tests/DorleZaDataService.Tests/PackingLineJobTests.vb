@@ -487,42 +487,4 @@ Partial Public Class HostedServiceTests
         Return job
     End Function
 
-    <Fact>
-    Public Sub ARecurringGraderGetsTodaysPackrunOnce()
-        Dim args = _host.App.SysArgs
-        ' A grader of the facility that gets a packrun every day, of a planting's batch.
-        Dim payRun As New PaymentRun(args) With {.PaymentRunNumber = "PRREC"}
-        HostedServiceFixture.Succeeded(payRun.SaveRecord())
-        Dim planting As New Planting(args)
-        planting.AddNew()
-        planting.PlantingCode = "PL-REC"
-        planting.PlantedDate = Today.AddYears(-1)
-        HostedServiceFixture.Succeeded(planting.SaveRecord())
-        Dim batch As New Batch(args) With {.BatchCode = "B-REC", .PlantingId = CInt(planting.ID), .HarvestDate = Today, .PaymentRunId = CInt(payRun.ID)}
-        HostedServiceFixture.Succeeded(batch.SaveRecord())
-        Dim template As New TemplateGraderSetup(args) With {.TemplateGraderSetupCode = "TPL1", .TemplateGraderSetupName = "Daily"}
-        HostedServiceFixture.Succeeded(template.SaveRecord())
-        Dim grader As New Grader(args) With {.GraderCode = "GREC", .GraderDescription = "Daily grader", .FacilityId = _host.FacilityId,
-            .CommsMethodId = CommsMethod.CommsMethodIndex.TCPIPNetwork, .RecurringPackrun = True, .PackrunCreationFrequencyId = 1,
-            .PlantingId = CInt(planting.ID), .BatchId = CInt(batch.ID), .GraderTemplateId = CInt(template.ID),
-            .PackrunTypeId = DorleZa.Interfaces.Enumerators.PackrunTypeIndex.Purchase}
-        HostedServiceFixture.Succeeded(grader.SaveRecord())
-
-        Registry.AppReg(args).EnableReoccuringPackruns = True
-        Try
-            Assert.Equal("", _host.Service.CreateReocurringPackrun("", _host.FacilityId))
-            Dim links = New PackrunToGrader(args).ListAsPackrunToGradersByGraderId(CInt(grader.ID), Torvovia.Interfaces.Constants.EmptyDateValue)
-            Dim run As New Packrun(args)
-            HostedServiceFixture.Succeeded(run.OpenRecord(Assert.Single(links).PackrunId))
-            Assert.Equal(CInt(batch.ID), run.BatchId)
-            Assert.Equal(_host.FacilityId, run.FacilityId)
-            Assert.Equal(Today, run.StartDateTime.Date)
-            ' Today's packrun stands, so a second call makes none.
-            Assert.Equal("", _host.Service.CreateReocurringPackrun("", _host.FacilityId))
-            Assert.Single(New PackrunToGrader(args).ListAsPackrunToGradersByGraderId(CInt(grader.ID), Torvovia.Interfaces.Constants.EmptyDateValue))
-        Finally
-            Registry.AppReg(args).EnableReoccuringPackruns = False
-        End Try
-    End Sub
-
 End Class

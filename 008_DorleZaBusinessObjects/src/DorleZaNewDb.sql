@@ -5554,6 +5554,7 @@ CREATE TYPE [dbo].[PalletLocation_TblType] AS TABLE ([PalletId] INT, [PalletNumb
 GO
 CREATE PROCEDURE [dbo].[sp_CreatePalletLocationTransaction] @Pallets [dbo].[PalletLocation_TblType] READONLY, @AppUserId INT AS
 BEGIN
+  SET NOCOUNT ON   -- the caller counts the pallets its batch updated
   INSERT INTO [dbo].[TransHeader] ([AppUserId], [ComputerName], [TransTypeId], [TransactionDate]) VALUES (@AppUserId, HOST_NAME(), 37, GETDATE())
   DECLARE @TransHeaderId INT = SCOPE_IDENTITY()
   INSERT INTO [dbo].[TransPallet] ([TransHeaderID], [PalletID], [PalletNumber], [PalletStatusID], [LocationRoomId], [LocationRoomAreaId],

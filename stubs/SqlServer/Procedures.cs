@@ -216,10 +216,10 @@ namespace SqlServerStandIn
             }
             var vars = BindParameters(def, given);
             var callers = _vars;
-            bool inProc = _inProc;
+            bool inProc = _inProc, noCount = _noCount;   // SET NOCOUNT in a procedure ends with it
             _inProc = true;
             try { RunNested(Tsql.Parse(def.Body), vars); }
-            finally { _inProc = inProc; }
+            finally { _inProc = inProc; _noCount = noCount; }
             foreach (var o in outputs)
                 if (vars.ContainsKey(o.Key)) callers[o.Value].Value = Coerce(vars[o.Key].Value, callers[o.Value].Type);
             return true;

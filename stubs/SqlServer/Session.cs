@@ -274,7 +274,9 @@ namespace SqlServerStandIn
                 var def = Procedure(new List<string>(proc.Split('.'))) ?? throw new SqlError(2812, "Could not find stored procedure '" + proc + "'.");
                 vars = BindParameters(def, ps.Select(p => new KeyValuePair<string, object>(p.Name == "" ? null : name(p), p.Value)).ToList());
                 first = 0;
+                bool noCount = _noCount;
                 ok = RunBatch(null, vars, inProc: true, stmts: Tsql.Parse(def.Body));
+                _noCount = noCount;
             }
             W.Byte(0x79); W.Int(ok ? 0 : -6);
             for (int i = first; i < ps.Count; i++)

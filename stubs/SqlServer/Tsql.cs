@@ -214,7 +214,7 @@ namespace SqlServerStandIn
                                 seenSet = true;
                                 break;
                             case "INSERT": case "UPDATE": case "DELETE":
-                                boundary = !(prev == "ON" || prev == "FOR" || cur[cur.Count - 1].IsOp(","));
+                                boundary = first == "SET" || !(prev == "ON" || prev == "FOR" || cur[cur.Count - 1].IsOp(","));   // SET NOCOUNT ON INSERT ... is two
                                 break;
                             case "ROLLBACK": boundary = prev != "WITH"; break;
                             case "ALTER": case "DROP": boundary = first != "ALTER"; break;

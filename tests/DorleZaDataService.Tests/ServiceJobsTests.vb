@@ -98,6 +98,12 @@ Public Class ServiceJobsTests
         Assert.True(_service.ValidatePalletLocationHeights(mapAreaId, "R", "1", startingHeight, 2, errMsg), errMsg)
         Assert.Equal(0, startingHeight)
         Assert.False(_service.ValidatePalletLocationHeights(mapAreaId, "R", "1", startingHeight, 3, errMsg))
+
+        ' Moved to the map room's row R, column 1, height 1: the pallet holds its new place and a LocatePallet (37)
+        ' transaction of the user holds the pallet there.
+        Assert.True(_service.MovePalletsToNewLocation(mapAreaId, "R", "1", 1, New List(Of String) From {number}, errMsg, areaId, "R", "2", False, False), errMsg)
+        Assert.Equal(mapRoomId & "/" & mapAreaId & "/" & mapRowId, CStr(_f.Sql("SELECT CONCAT(LocationRoomId, '/', LocationRoomAreaId, '/', LocationRowId) FROM dbo.Pallet WHERE PalletId = @p0", palletId)))
+        Assert.Equal(1, CInt(_f.Sql("SELECT COUNT(*) FROM dbo.TransPallet tp JOIN dbo.TransHeader th ON th.TransHeaderId = tp.TransHeaderID WHERE th.TransTypeId = 37 AND th.AppUserId > 0 AND tp.PalletID = @p0 AND tp.LocationRowId = @p1", palletId, mapRowId)))
     End Sub
 
     ''' <summary>A room with one area and one row R of two columns and two heights.</summary>
@@ -107,9 +113,12 @@ Public Class ServiceJobsTests
         areaId = _f.Insert("LocationRoomArea", "LocationRoomAreaCode, LocationRoomId, LocationRoomOrientationId, LocationRoomDoorLocationId, X, Y", code, roomId, 0, 1, 0, 0)
         rowId = _f.Insert("LocationRow", "LocationRowCode, LocationRowTypeId, LocationRoomAreaId, Columns, Height", "R", 1, areaId, 2, "2")
         For c As Integer = 1 To 2
-            _f.Insert("LocationRowToLocationColumn", "LocationRowId, LocationColumnId", rowId, _f.Insert("LocationColumn", "LocationColumnCode", c))
+            ' Columns and heights are one of a code for all rooms (a pallet's move finds them by code).
+            Dim columnId As Object = If(_f.Sql("SELECT LocationColumnId FROM dbo.LocationColumn WHERE LocationColumnCode = @p0", c.ToString()), _f.Insert("LocationColumn", "LocationColumnCode", c))
+            Dim heightId As Object = If(_f.Sql("SELECT LocationHeightId FROM dbo.LocationHeight WHERE LocationHeightCode = @p0", c.ToString()), _f.Insert("LocationHeight", "LocationHeightCode", c))
+            _f.Insert("LocationRowToLocationColumn", "LocationRowId, LocationColumnId", rowId, CInt(columnId))
             ' LocationRowToLocationHeight's id is no identity column in the create script.
-            _f.Insert("LocationRowToLocationHeight", "LocationRowToLocationHeightId, LocationRowId, LocationHeightId", rowId * 10 + c, rowId, _f.Insert("LocationHeight", "LocationHeightCode", c))
+            _f.Insert("LocationRowToLocationHeight", "LocationRowToLocationHeightId, LocationRowId, LocationHeightId", rowId * 10 + c, rowId, CInt(heightId))
         Next
     End Sub
 

@@ -18,11 +18,7 @@ Public Class DespatchEdiExportTests
             $"Data Source=127.0.0.1,1433;Initial Catalog=EdiTest{Guid.NewGuid().ToString("N").Substring(0, 8)};User ID=sa;Password=sa", False)
         DorleZaApplication.InstallAndRegister(app.SysArgs).ThrowIfError()
         app.SysArgs.AppUserId = 1
-        Dim dir = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        Do Until File.Exists(Path.Combine(dir.FullName, "examples", "data", "master.sql"))
-            dir = dir.Parent
-        Loop
-        DorleZaExamples.ExampleRecords.Master(app.SysArgs, Path.Combine(dir.FullName, "examples", "data"))
+        DorleZaExamples.ExampleRecords.Master(app.SysArgs, ExampleFiles.DataFolder())
         Dim despatch As New Despatch(app.SysArgs)
         despatch.OpenRecordByFilterArguments(New Despatch.FilterArguments With {.DespatchRef = "D-2001"}).ThrowIfError()
         Dim formatId As Integer = despatch.Order.Customer.CustomerGroup.EdiExportFormatId

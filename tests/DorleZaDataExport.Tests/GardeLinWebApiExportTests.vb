@@ -58,11 +58,7 @@ Public Class GardeLinWebApiExportTests
         ''' <summary>examples/data of the repository the tests run in.</summary>
         Public ReadOnly Property ExampleData As String
             Get
-                Dim dir = New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-                Do Until IO.File.Exists(IO.Path.Combine(dir.FullName, "examples", "data", "master.sql"))
-                    dir = dir.Parent
-                Loop
-                Return IO.Path.Combine(dir.FullName, "examples", "data")
+                Return ExampleFiles.DataFolder()
             End Get
         End Property
 

@@ -26,11 +26,7 @@ Public Class FreshPackKiwiImportTests
             If installed.Result <> IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException(installed.ErrorMessage)
             NotificationRegistry.Register(App)
             App.SysArgs.AppUserId = 1
-            Dim dir = New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-            Do Until IO.File.Exists(IO.Path.Combine(dir.FullName, "examples", "data", "master.sql"))
-                dir = dir.Parent
-            Loop
-            ExampleData = IO.Path.Combine(dir.FullName, "examples", "data")
+            ExampleData = ExampleFiles.DataFolder()
         End Sub
     End Class
 

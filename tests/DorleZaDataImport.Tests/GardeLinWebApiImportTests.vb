@@ -36,11 +36,7 @@ Public Class GardeLinWebApiImportTests
             If installed.Result <> IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException(installed.ErrorMessage)
             NotificationRegistry.Register(App)
             App.SysArgs.AppUserId = 1
-            Dim dir = New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-            Do Until IO.File.Exists(IO.Path.Combine(dir.FullName, "examples", "data", "master.sql"))
-                dir = dir.Parent
-            Loop
-            ExampleData = IO.Path.Combine(dir.FullName, "examples", "data")
+            ExampleData = ExampleFiles.DataFolder()
             Dim probe As New TcpListener(IPAddress.Loopback, 0)
             probe.Start() : Dim port = CType(probe.LocalEndpoint, IPEndPoint).Port : probe.Stop()
             Server = New GardeLinWebApiServer($"http://127.0.0.1:{port}/", DataDir)

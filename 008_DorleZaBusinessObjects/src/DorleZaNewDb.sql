@@ -5519,8 +5519,22 @@ FROM [dbo].[PalletLine]
 GO
 -- the pallet roll-up (Pallet.RecalculatePalletLines, after packs move onto or off pallets: receipts, tipping, palletising,
 -- stock returns, reinstated packs): a pallet's lines are its packs that are neither deleted nor written off (write-offs have
--- their own lines), one line a product, batch, pack job, QC lot, picker, pick rate, field pack quality, pack day, dates and
--- fair trade flag, holding the count of its packs and their weight; the supplier's receipt is the pallet's inwards receipt.
+-- their own lines, sp_UpdateWriteOffPalletLines), one line a product, batch, pack job, QC lot, picker, pick rate, field pack
+-- quality, pack day, dates and fair trade flag, holding the count of its packs and their weight; the supplier's receipt is
+-- the pallet's inwards receipt. vw_PalletPackLines gives both roll-ups their lines.
+CREATE VIEW [dbo].[vw_PalletPackLines] AS
+SELECT p.[PalletID] AS [PalletId], p.[ProductID] AS [ProductId], p.[BatchId], p.[PackJobID] AS [PackJobId], p.[PackrunQcLotId],
+  p.[PickerId], p.[PickRateId], p.[FieldPackQualityId], CAST(p.[PackedOnDate] AS DATE) AS [PackDate], p.[DisplayUntilDate],
+  p.[BestBeforeDate], p.[HarvestDate], COUNT(*) AS [Quantity], SUM(p.[Weight]) AS [Weight], p.[FairTrade],
+  CASE WHEN pa.[InwardsReceiptId] > 0 THEN pa.[InwardsReceiptId] ELSE 0 END AS [SupplierInwardsReceiptId],
+  CASE WHEN p.[PackStatusID] = 6 THEN 1 ELSE 0 END AS [WrittenOff]
+FROM [dbo].[Pack] p
+  JOIN [dbo].[Pallet] pa ON pa.[PalletId] = p.[PalletID]
+WHERE p.[DeletedDate] > GETDATE() AND p.[PackStatusID] <> 4
+GROUP BY p.[PalletID], p.[ProductID], p.[BatchId], p.[PackJobID], p.[PackrunQcLotId], p.[PickerId], p.[PickRateId],
+  p.[FieldPackQualityId], CAST(p.[PackedOnDate] AS DATE), p.[DisplayUntilDate], p.[BestBeforeDate], p.[HarvestDate], p.[FairTrade],
+  pa.[InwardsReceiptId], CASE WHEN p.[PackStatusID] = 6 THEN 1 ELSE 0 END;
+GO
 CREATE TYPE [dbo].[PalletId_TblType] AS TABLE ([PalletId] INT NOT NULL)
 GO
 CREATE PROCEDURE [dbo].[sp_BulkUpdatePalletLines] @PalletIds [dbo].[PalletId_TblType] READONLY AS
@@ -5529,15 +5543,11 @@ BEGIN
   INSERT INTO [dbo].[PalletLine] ([PalletId], [ProductId], [BatchId], [PackJobId], [PackrunQcLotId], [PickerId], [PickRateId],
     [FieldPackQualityId], [PackDate], [DisplayUntilDate], [BestBeforeDate], [HarvestDate], [Quantity], [Weight], [FairTrade],
     [SupplierInwardsReceiptId])
-  SELECT p.[PalletID], p.[ProductID], p.[BatchId], p.[PackJobID], p.[PackrunQcLotId], p.[PickerId], p.[PickRateId],
-    p.[FieldPackQualityId], CAST(p.[PackedOnDate] AS DATE), p.[DisplayUntilDate], p.[BestBeforeDate], p.[HarvestDate], COUNT(*),
-    SUM(p.[Weight]), p.[FairTrade], CASE WHEN pa.[InwardsReceiptId] > 0 THEN pa.[InwardsReceiptId] ELSE 0 END
-  FROM [dbo].[Pack] p
-    JOIN [dbo].[Pallet] pa ON pa.[PalletId] = p.[PalletID]
-  WHERE p.[PalletID] IN (SELECT [PalletId] FROM @PalletIds) AND p.[DeletedDate] > GETDATE() AND p.[PackStatusID] NOT IN (4, 6)
-  GROUP BY p.[PalletID], p.[ProductID], p.[BatchId], p.[PackJobID], p.[PackrunQcLotId], p.[PickerId], p.[PickRateId],
-    p.[FieldPackQualityId], CAST(p.[PackedOnDate] AS DATE), p.[DisplayUntilDate], p.[BestBeforeDate], p.[HarvestDate], p.[FairTrade],
-    pa.[InwardsReceiptId]
+  SELECT [PalletId], [ProductId], [BatchId], [PackJobId], [PackrunQcLotId], [PickerId], [PickRateId],
+    [FieldPackQualityId], [PackDate], [DisplayUntilDate], [BestBeforeDate], [HarvestDate], [Quantity], [Weight], [FairTrade],
+    [SupplierInwardsReceiptId]
+  FROM [dbo].[vw_PalletPackLines]
+  WHERE [PalletId] IN (SELECT [PalletId] FROM @PalletIds) AND [WrittenOff] = 0
 END
 GO
 CREATE PROCEDURE [dbo].[sp_UpdatePalletLines] @PalletId INT AS
@@ -5566,7 +5576,7 @@ END
 GO
 -- write-off pallet lines (Pallet.RecalculateWriteOffPalletLines after packs are written off or reinstated; the pallet stock
 -- data source of ReportDataFactory reads them beside PalletLine): a pallet's written-off packs that are not deleted, rolled up
--- as sp_BulkUpdatePalletLines rolls up its other packs.
+-- by vw_PalletPackLines as sp_BulkUpdatePalletLines rolls up its other packs.
 CREATE TABLE [dbo].[WriteOffPalletLine] (
   [WriteOffPalletLineId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [PalletId] INT DEFAULT -1, [ProductId] INT DEFAULT -1,
   [BatchId] INT DEFAULT -1, [PackJobId] INT DEFAULT -1, [PackrunQcLotId] INT DEFAULT -1,
@@ -5583,15 +5593,11 @@ BEGIN
   INSERT INTO [dbo].[WriteOffPalletLine] ([PalletId], [ProductId], [BatchId], [PackJobId], [PackrunQcLotId], [PickerId], [PickRateId],
     [FieldPackQualityId], [PackDate], [DisplayUntilDate], [BestBeforeDate], [HarvestDate], [Quantity], [Weight], [FairTrade],
     [SupplierInwardsReceiptId])
-  SELECT p.[PalletID], p.[ProductID], p.[BatchId], p.[PackJobID], p.[PackrunQcLotId], p.[PickerId], p.[PickRateId],
-    p.[FieldPackQualityId], CAST(p.[PackedOnDate] AS DATE), p.[DisplayUntilDate], p.[BestBeforeDate], p.[HarvestDate], COUNT(*),
-    SUM(p.[Weight]), p.[FairTrade], CASE WHEN pa.[InwardsReceiptId] > 0 THEN pa.[InwardsReceiptId] ELSE 0 END
-  FROM [dbo].[Pack] p
-    JOIN [dbo].[Pallet] pa ON pa.[PalletId] = p.[PalletID]
-  WHERE p.[PalletID] = @PalletId AND p.[DeletedDate] > GETDATE() AND p.[PackStatusID] = 6
-  GROUP BY p.[PalletID], p.[ProductID], p.[BatchId], p.[PackJobID], p.[PackrunQcLotId], p.[PickerId], p.[PickRateId],
-    p.[FieldPackQualityId], CAST(p.[PackedOnDate] AS DATE), p.[DisplayUntilDate], p.[BestBeforeDate], p.[HarvestDate], p.[FairTrade],
-    pa.[InwardsReceiptId]
+  SELECT [PalletId], [ProductId], [BatchId], [PackJobId], [PackrunQcLotId], [PickerId], [PickRateId],
+    [FieldPackQualityId], [PackDate], [DisplayUntilDate], [BestBeforeDate], [HarvestDate], [Quantity], [Weight], [FairTrade],
+    [SupplierInwardsReceiptId]
+  FROM [dbo].[vw_PalletPackLines]
+  WHERE [PalletId] = @PalletId AND [WrittenOff] = 1
 END
 GO
 -- issue 19 / despatch (the data service's GetDespatchDetails, GetDespatchDetailsLoose, DespatchPallet and UndespatchPallet:

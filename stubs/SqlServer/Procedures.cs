@@ -174,8 +174,8 @@ namespace SqlServerStandIn
                 object value = given.Count > 0 ? given[0].Value : null;
                 if (!ScalarTypes.Contains(type))
                 {
-                    var columns = value is Var ? null : TableTypeColumns(type);
                     if (value is Var) { vars[name] = (Var)value; continue; }
+                    var columns = TableTypeColumns(type);
                     if (columns == null) throw new SqlError(2715, "Column, parameter, or variable " + name + ": Cannot find data type " + type + ".");
                     var tv = vars[name] = NewTableVar(columns);
                     foreach (var row in value as List<object[]> ?? new List<object[]>())

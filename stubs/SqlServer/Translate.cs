@@ -328,6 +328,7 @@ namespace SqlServerStandIn
                     L.RemoveAt(i);
                     i--;
                 }
+                else if (t.Kids.Count > 0 && t.Kids[0].Is("SELECT") && MaxOfValues(t.Kids) != null) L[i] = new Tok(K.Raw, "(" + MaxOfValues(t.Kids) + ")");
                 else
                 {
                     bool stringy;
@@ -335,6 +336,22 @@ namespace SqlServerStandIn
                     L[i] = new Tok(K.Raw, "(" + inner + ")") { Stringy = stringy };
                 }
             }
+        }
+
+        /// <summary>
+        /// SELECT MAX(v) FROM (VALUES (a), (b), ...) AS x(v), the greatest (MIN: least) of a row's values but NULLs, as
+        /// GREATEST over each value or, where it is NULL, the first other one that is not (MariaDB's derived tables
+        /// can't see the outer row); null when the tokens are not of that form.
+        /// </summary>
+        private string MaxOfValues(List<Tok> k)
+        {
+            int a = k.Count == 8 && k[6].IsName ? 0 : 1;
+            if (k.Count != 8 - a || !k[0].Is("SELECT") || !(k[1].Is("MAX") || k[1].Is("MIN")) || k[2].Kind != K.Paren || !k[3].Is("FROM")
+                || k[4].Kind != K.Paren || k[4].Kids.Count < 2 || !k[4].Kids[0].Is("VALUES") || a == 0 && !k[5].Is("AS") || k[7 - a].Kind != K.Paren) return null;
+            var rows = Tsql.SplitCommas(k[4].Kids.Skip(1).ToList());
+            if (rows.Any(r => r.Count != 1 || r[0].Kind != K.Paren || Tsql.SplitCommas(r[0].Kids).Count != 1)) return null;
+            var values = rows.Select(r => Tr(r[0].Kids)).ToList();
+            return (k[1].Is("MAX") ? "GREATEST(" : "LEAST(") + string.Join(", ", values.Select(v => "COALESCE(" + v + ", " + string.Join(", ", values) + ")")) + ")";
         }
 
         private static readonly HashSet<string> StringFunctions = new HashSet<string>(StringComparer.OrdinalIgnoreCase)
@@ -542,8 +559,8 @@ namespace SqlServerStandIn
         }
 
         // ------------------------------------------------------------------ string +
-        /// <summary>a + b where a side is a string becomes CONCAT(a, b) (NULL if any part is NULL, as in SQL Server).</summary>
-        private static void Concat(List<Tok> L)
+        /// <summary>a + b where a side is a string, or every side a string column, becomes CONCAT(a, b) (NULL if any part is NULL, as in SQL Server).</summary>
+        private void Concat(List<Tok> L)
         {
             int start = 0;
             for (int i = 0; i <= L.Count; i++)
@@ -558,7 +575,7 @@ namespace SqlServerStandIn
                     bool literal = ops.Any(o => o.Count == 1 && (o[0].Kind == K.Str && !o[0].FromParam || o[0].Stringy));
                     bool number = ops.Any(o => o.Count == 1 && o[0].Kind == K.Num);
                     bool param = ops.Any(o => o.Count == 1 && o[0].Kind == K.Str && o[0].FromParam);
-                    if (literal || param && !number)
+                    if (literal || param && !number || !number && ops.All(o => o.Count == 1 && (o[0].Kind == K.Str || StringColumn(o[0]))))
                     {
                         var c = new Tok(K.Raw, "CONCAT(" + string.Join(", ", ops.Select(Emit)) + ")") { Stringy = true };
                         L.RemoveRange(start, seg.Count);
@@ -568,6 +585,30 @@ namespace SqlServerStandIn
                 }
                 start = i + 1;
             }
+        }
+
+        private static readonly System.Collections.Concurrent.ConcurrentDictionary<string, bool> StringColumns =
+            new System.Collections.Concurrent.ConcurrentDictionary<string, bool>(StringComparer.OrdinalIgnoreCase);
+
+        /// <summary>
+        /// Whether a token names a column (Col, [Col] or t.Col) that is of a string type wherever the catalog's
+        /// tables and views hold a column of that name; T-SQL's + joins two such columns as strings.
+        /// </summary>
+        private bool StringColumn(Tok t)
+        {
+            string name = t.Kind == K.Quoted || t.Kind == K.Word && !Keywords.Contains(t.Text) ? t.Text
+                : t.Kind == K.Raw && t.Text.EndsWith("`") && !t.Stringy ? t.Text.Substring(t.Text.LastIndexOf('`', t.Text.Length - 2) + 1).TrimEnd('`') : null;
+            if (name == null || name.StartsWith("@")) return false;
+            string key = _catalog + "|" + name;
+            bool stringy;
+            if (StringColumns.TryGetValue(key, out stringy)) return stringy;
+            string p = Db(_catalog, "");
+            var types = Query("SELECT DISTINCT DATA_TYPE FROM information_schema.COLUMNS WHERE LEFT(TABLE_SCHEMA," + (p.Length - 3) + ")=" + Lit(p.Substring(0, p.Length - 3))
+                              + " AND COLUMN_NAME=" + Lit(name)).Select(r => Convert.ToString(r[0])).ToList();
+            if (types.Count == 0) return false;
+            stringy = types.All(d => d.EndsWith("char") || d.EndsWith("text"));
+            StringColumns[key] = stringy;
+            return stringy;
         }
     }
 }

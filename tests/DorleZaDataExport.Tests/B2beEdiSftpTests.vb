@@ -25,6 +25,7 @@ Public Class B2beEdiSftpTests
         Dim sent As String = Path.Combine(_root, ".sftp", "files", Path.GetFileName(saved))
         Assert.True(File.Exists(sent))
         Assert.Equal(File.ReadAllText(saved), File.ReadAllText(sent))
+        Assert.Contains("<InvoiceNumber>PHB2BE1</InvoiceNumber>", File.ReadAllText(sent))
         Assert.Contains("<PONumber>4500012345</PONumber>", File.ReadAllText(sent))
         Assert.Contains("<ProductCode>APL-12</ProductCode>", File.ReadAllText(sent))
         File.Delete(sent)
@@ -71,7 +72,7 @@ Public Class B2beEdiSftpTests
         vendorAddress.SaveRecord().ThrowIfError()
         Dim buyerAddress As New EntityAddress(sysArgs) With {.EntityId = CInt(buyer.ID), .EntityAddressTypeId = addressType, .StreetRoad = "Distribution Drive"}
         buyerAddress.SaveRecord().ThrowIfError()
-        Dim site As New Facility(sysArgs) With {.FacilityCode = "PH1", .FacilityDescription = "Packhouse One", .EntityId = CInt(vendor.ID)}
+        Dim site As New Facility(sysArgs) With {.FacilityCode = "PH1", .FacilityDescription = "Packhouse One", .EntityId = CInt(vendor.ID), .EdiName = "PH"}
         site.SaveRecord().ThrowIfError()
         Dim customer As New Customer(sysArgs) With {.EntityId = CInt(buyer.ID), .CustomerCode = "ALDI", .CustomerDescription = "ALDI DC1", .ExternalCustomerCode = "ALDI-DC1"}
         customer.SaveRecord().ThrowIfError()

@@ -6152,3 +6152,82 @@ FROM [dbo].[Pack] pk
 WHERE plt.[IsBinPalletType] = 1 AND pa.[TippedPackrunId] > 0
 GROUP BY pk.[BatchId];
 GO
+-- #19 PrintOrderTaxInvoice (format 1: ReportHelper.CreateSalesInvoiceReport reads an exported despatch, as FinaliseOrder leaves
+-- it, through ReportDataFactory.GetDespatchSalesInvoiceDataSource): one row a sales invoice line of a despatch, with its
+-- invoice, order line, product, despatch, order, customer, delivery address, source facility and trader; the despatch's
+-- supplier. No table holds a payment method code, a customer payment method code, fair trade figures, a credit note of an
+-- invoice line or custom product texts: NULL.
+CREATE VIEW [dbo].[vw_DespatchSalesInvoice] AS
+SELECT D.DespatchID, D.DespatchRef, D.DespatchDate, D.EstimatedArrivalDate, D.PalletSpaces, O.OrderID, O.OrderTypeID, O.OrderNumber, O.PONumber,
+  F.FacilityCode AS SourceFacilityCode, F.FacilityDescription AS SourceFacilityDestination, FA.StreetNumber AS SourceStreetNo,
+  FA.StreetRoad AS SourceRoad, FA.Suburb AS SourceSuburb, FA.CityTown AS SourceCity, FA.Country AS SourceCountry,
+  FA.PostalCode AS SourcePostCode, FA.Region AS SourceRegion, C.CustomerCode AS DestinationCode, C.CustomerDescription AS DestinationDescription,
+  DA.StreetNumber AS DestinationStreetNo, DA.StreetRoad AS DestinationRoad, DA.Suburb AS DestinationSuburb, DA.CityTown AS DestinationCity,
+  DA.Country AS DestinationCountry, DA.PostalCode AS DestinationPostCode, DA.Region AS DestinationRegion, CPD.CustomerProductNumber,
+  CPD.CustomerProductDescription, SIL.Quantity AS PackQuantity, SIL.Quantity, SIL.UnitPrice, OL.OrderUnitTypeID,
+  SIL.Quantity * SIL.UnitPrice AS TotalPrice, CG.VendorNumber, T.TransportCompanyCode, T.TransportCompanyDescription, CE.GstRegistrationNo,
+  O.PaymentTerms, V.VarietyCode, V.VarietyDescription, PS.ProductSizeCode, PS.ProductSizeDescription, PR.ProductOf, H.HandlingUnitCode,
+  H.HandlingUnitDescription, PK.PackTypeCode, PK.PackTypeDescription, D.PalletSpaces AS PalletCount, D.ChepDocketNumber, D.GSTApplicable,
+  PR.FruitPerPack, PR.GSTApplicable AS GSTApplicableProduct, D.PrimaryDespatch, CU.CurrencyCode, PR.ProduceId, PD.ProduceCode,
+  PD.ProduceDescription, C.MarketCreditNumber, CAST(NULL AS NVARCHAR(20)) AS CustomerPaymentMethodCode, O.OrderDate,
+  F.MarketCreditSystemCode AS SourceFacilityMarketCreditSystemCode, F.LabelAddressText AS SourceFacilityLabelAddress, SU.SupplierDescription,
+  G.GradeDescription, SI.SalesInvoiceDate, O.DeliveryDocketNumber, CAST(NULL AS NVARCHAR(20)) AS PaymentMethodCode, TR.TraderCode,
+  TR.TraderDescription AS TraderName, CAST(NULL AS DECIMAL(18,4)) AS FairTradeQuantity, CAST(NULL AS DECIMAL(18,4)) AS FairTradeRatePerPack,
+  CAST(NULL AS INT) AS CreditNoteId, O.RequiredDate, D.FreightCustomerNumber, FC.FreightChargeCode, C.CustomerID, D.TransportCost,
+  CAST(NULL AS NVARCHAR(50)) AS CustomExternalProductCode, CAST(NULL AS NVARCHAR(100)) AS CustomLabelProductText
+FROM [dbo].[SalesInvoiceLine] AS SIL
+  INNER JOIN [dbo].[SalesInvoice] AS SI ON SIL.SalesInvoiceID = SI.SalesInvioceID
+  INNER JOIN [dbo].[Despatch] AS D ON SI.DespatchID = D.DespatchID
+  INNER JOIN [dbo].[Product] AS PR ON SIL.ProductID = PR.ProductId
+  LEFT OUTER JOIN [dbo].[OrderLine] AS OL ON SIL.OrderLineId = OL.OrderLineID
+  LEFT OUTER JOIN [dbo].[Order] AS O ON D.OrderID = O.OrderID
+  LEFT OUTER JOIN [dbo].[Customer] AS C ON O.CustomerID = C.CustomerID
+  LEFT OUTER JOIN [dbo].[Entity] AS CE ON C.EntityID = CE.EntityId
+  LEFT OUTER JOIN [dbo].[CustomerGroup] AS CG ON C.CustomerGroupID = CG.CustomerGroupID
+  LEFT OUTER JOIN [dbo].[CustomerGroupProductDefinition] AS CPD ON CPD.CustomerGroupId = C.CustomerGroupID AND CPD.ProductId = PR.ProductId
+  LEFT OUTER JOIN [dbo].[EntityAddress] AS DA ON D.EntityAddressID = DA.EntityAddressId
+  LEFT OUTER JOIN [dbo].[Facility] AS F ON D.SourceFacilityId = F.FacilityId
+  LEFT OUTER JOIN [dbo].[EntityAddress] AS FA ON F.EntityId = FA.EntityId
+  LEFT OUTER JOIN [dbo].[TransportCompany] AS T ON D.LocalTransportCompanyID = T.TransportCompanyId
+  LEFT OUTER JOIN [dbo].[Currency] AS CU ON O.CurrencyId = CU.CurrencyId
+  LEFT OUTER JOIN [dbo].[Trader] AS TR ON O.TraderId = TR.TraderId
+  LEFT OUTER JOIN [dbo].[FreightCharge] AS FC ON D.FreightChargeId = FC.FreightChargeId
+  LEFT OUTER JOIN [dbo].[Supplier] AS SU ON D.SupplierID = SU.SupplierId
+  LEFT OUTER JOIN [dbo].[Variety] AS V ON PR.VarietyId = V.VarietyId
+  LEFT OUTER JOIN [dbo].[ProductSize] AS PS ON PR.ProductSizeId = PS.ProductSizeId
+  LEFT OUTER JOIN [dbo].[HandlingUnit] AS H ON PR.HandlingUnitId = H.HandlingUnitId
+  LEFT OUTER JOIN [dbo].[PackType] AS PK ON PR.PackTypeId = PK.PackTypeId
+  LEFT OUTER JOIN [dbo].[Produce] AS PD ON PR.ProduceId = PD.ProduceId
+  LEFT OUTER JOIN [dbo].[Grade] AS G ON PR.GradeId = G.GradeId
+WHERE SIL.DeletedDate > GETDATE();
+GO
+-- #19 FreshShift inwards (FreshShiftService's GetGraderProductionData, ReturnInwardsQty: FreshShiftProductionDataFetch's inwards
+-- rows): the bins tipped onto a grader's packruns (the pallets of its TipBin transactions, type 4), counted by the day of the
+-- transaction and the variety of the bin's product.
+CREATE VIEW [dbo].[vw_FreshShiftInwardsData] AS
+SELECT CAST(TransHeader.TransactionDate AS DATE) AS TippedDate, Variety.VarietyCode, COUNT(DISTINCT TransPallet.PalletID) AS BinCount, Grader.GraderCode
+FROM [dbo].[TransPallet]
+  INNER JOIN [dbo].[TransHeader] ON TransPallet.TransHeaderID = TransHeader.TransHeaderId
+  INNER JOIN [dbo].[PackrunToGrader] ON TransPallet.TippedPackrunId = PackrunToGrader.PackrunId
+  INNER JOIN [dbo].[Grader] ON PackrunToGrader.GraderId = Grader.GraderId
+  INNER JOIN [dbo].[Pallet] ON TransPallet.PalletID = Pallet.PalletId
+  LEFT JOIN [dbo].[Product] ON Pallet.ProductId = Product.ProductId
+  LEFT JOIN [dbo].[Variety] ON Product.VarietyId = Variety.VarietyId
+WHERE TransHeader.TransTypeId = 4
+GROUP BY CAST(TransHeader.TransactionDate AS DATE), Variety.VarietyCode, Grader.GraderCode;
+GO
+-- #19 FreshShift waste (FreshShiftService's GetGraderProductionData, ReturnRejectQty: FreshShiftProductionDataFetch's waste rows):
+-- the bins (pallets) holding packs of a waste grade (Grade.IsWaste) packed on a grader's packruns, counted by grader and the
+-- time the bin was made.
+CREATE VIEW [dbo].[vw_FreshShiftWasteData] AS
+SELECT Grader.GraderCode, COUNT(DISTINCT Pallet.PalletId) AS BinCount, Pallet.CreatedDateTime
+FROM [dbo].[Pack]
+  INNER JOIN [dbo].[Pallet] ON Pack.PalletID = Pallet.PalletId
+  INNER JOIN [dbo].[Product] ON Pack.ProductID = Product.ProductId
+  INNER JOIN [dbo].[Grade] ON Product.GradeId = Grade.GradeId
+  INNER JOIN [dbo].[PackJob] ON Pack.PackJobID = PackJob.PackJobID
+  INNER JOIN [dbo].[PackrunToGrader] ON PackJob.PackrunID = PackrunToGrader.PackrunId
+  INNER JOIN [dbo].[Grader] ON PackrunToGrader.GraderId = Grader.GraderId
+WHERE Grade.IsWaste = 1 AND Pack.DeletedDate > GETDATE()
+GROUP BY Grader.GraderCode, Pallet.CreatedDateTime;
+GO

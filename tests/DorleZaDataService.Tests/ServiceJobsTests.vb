@@ -252,6 +252,32 @@ Public Class ServiceJobsTests
         Dim printerId = _f.Insert("Printer", "PrinterCode, PrinterDescription, NetworkShare", "TILL", "Till printer", "till")
         Assert.False(_service.PrintOrderTaxInvoice(orderId, printerId, 0, 2, errMsg))
         Assert.Equal("Please select valid Tax Invoice Format.", errMsg)
+        ' Format 1 makes the market store invoice of the finalised (exported) despatch, which goes to cloud printers only.
+        Assert.False(_service.PrintOrderTaxInvoice(orderId, printerId, 0, 1, errMsg))
+        Assert.Equal("Printer is not set up for cloud printing.", errMsg)
+    End Sub
+
+    <Fact>
+    Public Sub LocatedPalletsAreDespatchedTheirPlaceLeftAndThePalletsAboveMovedDown()
+        Dim productId As Integer
+        Dim despatchId As Integer = NewDespatch("D6", productId)
+        Dim roomId As Integer, areaId As Integer, rowId As Integer
+        MakeRoom("MAP6", True, roomId, areaId, rowId)
+        Dim firstId As Integer, secondId As Integer
+        Dim first As String = NewPalletOfPacks(productId, 1, firstId)
+        Dim second As String = NewPalletOfPacks(productId, 1, secondId)
+        Dim errMsg As String = ""
+        ' Stacked in row R, column 1: the first at height 1, the second on it.
+        Assert.True(_service.MovePalletsToNewLocation(areaId, "R", "1", 1, New List(Of String) From {first}, errMsg, areaId, "R", "2", False, False), errMsg)
+        Assert.True(_service.MovePalletsToNewLocation(areaId, "R", "1", 2, New List(Of String) From {second}, errMsg, areaId, "R", "2", False, False), errMsg)
+
+        Assert.True(_service.DespatchLocatedPallets(despatchId, areaId, "R", "1", False, New List(Of String) From {first}, errMsg, True, "tablet"), errMsg)
+        Assert.Equal(CInt(PalletStatus.PalletStatusIndex.Despatched) & "/-1", CStr(_f.Sql("SELECT CONCAT(PalletStatusId, '/', LocationRoomAreaId) FROM dbo.Pallet WHERE PalletId = @p0", firstId)))
+        Assert.Equal(1, CInt(_f.Sql("SELECT COUNT(*) FROM dbo.DespatchPack WHERE DespatchId = @p0 AND PalletId = @p1", despatchId, firstId)))
+        Assert.Equal("1", CStr(_f.Sql("SELECT h.LocationHeightCode FROM dbo.Pallet p JOIN dbo.LocationHeight h ON h.LocationHeightId = p.LocationHeightId WHERE p.PalletId = @p0", secondId)))
+
+        Assert.False(_service.DespatchLocatedPallets(despatchId, areaId, "R", "1", False, New List(Of String) From {first}, errMsg, True, "tablet"))
+        Assert.Contains("already despatched", errMsg)
     End Sub
 
     ''' <summary>
@@ -444,6 +470,10 @@ Public Class ServiceJobsTests
         Dim userId As Integer
         Dim fullName As String = ""
         Assert.True(qm.LoginToFreshPack("nobody", "wrong", errMsg, userId, fullName))
+        ' A pallet enquiry takes pallet numbers only.
+        Dim palletData As DataSet = Nothing
+        Assert.False(qm.PalletEnquiryDataSet("PAL-X", palletData, errMsg))
+        Assert.Equal("'PAL-X' is not valid Pallet Number.", errMsg)
     End Sub
 
     <Fact>
@@ -505,13 +535,36 @@ Public Class ServiceJobsTests
             _f.Insert("Pack", "PackNumber, ProductID, PackJobID, FacilityId, PackedOnDate", $"FS{i}", productId, jobId, _f.FacilityId(), Today)
         Next
 
+        ' The line's grader: a bin of the product tipped onto its packrun today, and a bin of waste packed on it (both bins'
+        ' packs were packed yesterday, so that they are not today's production).
+        Dim graderId = _f.Insert("Grader", "GraderCode, GraderDescription, FacilityId", "LINE9", "Line nine", _f.FacilityId())
+        _f.Insert("PackrunToGrader", "PackrunId, GraderId", CInt(run.ID), graderId)
+        Dim varietyId = _f.Insert("Variety", "VarietyCode, VarietyDescription", "V9", "Variety Nine")
+        _f.Sql("UPDATE dbo.Product SET VarietyId = @p0 WHERE ProductId = @p1", varietyId, productId)
+        Dim binId As Integer
+        Dim bin As String = _f.NewPallet(binId)
+        _f.Sql("UPDATE dbo.Pallet SET ProductId = @p0 WHERE PalletId = @p1", productId, binId)
+        _f.Insert("Pack", "PackNumber, ProductID, PackJobID, PalletID, PackStatusID, FacilityId, PackedOnDate", "FSB1", productId, jobId, binId,
+                  CInt(PackStatus.PackStatusIndex.Instore), _f.FacilityId(), Today.AddDays(-1))
+        Dim tipped As String = _service.TipBin(bin, CInt(run.ID), 0D, False, "scale1")
+        Assert.True(tipped = "", tipped)
+        Dim wasteGradeId = _f.Insert("Grade", "GradeCode, GradeDescription, IsWaste", "W9", "Waste", True)
+        Dim wasteId = _f.Insert("Product", "ProductCode, ProductDescription, GradeId", "PRW", "Waste", wasteGradeId)
+        Dim wasteJobId = _f.Insert("PackJob", "PackrunID, ProductID", CInt(run.ID), wasteId)
+        Dim wasteBinId As Integer
+        _f.NewPallet(wasteBinId)
+        _f.Insert("Pack", "PackNumber, ProductID, PackJobID, PalletID, FacilityId, PackedOnDate", "FSW1", wasteId, wasteJobId, wasteBinId, _f.FacilityId(), Today.AddDays(-1))
+
         Dim args As New DorleZa.DataExport.FreshShiftExportArgs With {.ProductionAreaCode = "LINE9", .StartDate = Today, .EndDate = Today.AddDays(1),
-            .ReturnInwardsQty = False, .ReturnRejectQty = False}
+            .ReturnInwardsQty = True, .ReturnRejectQty = True}
         Assert.True(fs.GetGraderProductionData(args), args.ErrMsg)
         Assert.Equal(6, args.ProductionQuantity)
         Dim line As DataRow = args.ProductionDs.Rows.Cast(Of DataRow).Single()
         Assert.Equal(CStr(_f.Sql("SELECT PackrunCode FROM dbo.Packrun WHERE PackrunId = @p0", CInt(run.ID))), line("ProductionReference"))
         Assert.Equal(6D, CDec(line("TECount")))
+        Assert.Equal(1, args.InwardsQuantity)
+        Assert.Equal("V9", args.InwardDs.Rows.Cast(Of DataRow).Single()("VarietyCode"))
+        Assert.Equal(1, args.RejectQuantity)
     End Sub
 
 #End Region

@@ -6152,6 +6152,44 @@ FROM [dbo].[Pack] pk
 WHERE plt.[IsBinPalletType] = 1 AND pa.[TippedPackrunId] > 0
 GROUP BY pk.[BatchId];
 GO
+-- #19 DespatchProducts (the data service's counter despatch: Pallet.GetInventoryForDespatch reads vw_PalletListForMarketStoreSale
+-- and vw_RolledUpPalletListForMarketStoreSale with the same columns and merges them): the packs of each pallet, one row a pallet,
+-- product, grower (the pack's planting's supplier) and pack day, with their count (Units) and weight; the product's weight and
+-- order unit, its handling unit's CountUnitsAtPalletLevel. The rolled-up view holds the pallets whose handling unit counts its
+-- units at pallet level, the other the rest, so that the merge lists each pallet once.
+CREATE VIEW [dbo].[vw_PalletListForMarketStoreSale] AS
+SELECT Pallet.PalletId, Pallet.PalletNumber, Pallet.FacilityId, Pallet.PalletTypeId AS PalletTypeID, PalletType.PalletTypeDescription AS [Pallet Type],
+  Pallet.PalletStatusId AS PalletStatusID, COUNT(Pack.PackID) AS Units, CAST(Pack.PackedOnDate AS DATE) AS PackedDate, SUM(Pack.Weight) AS PackWeight,
+  ISNULL(HandlingUnit.CountUnitsAtPalletLevel, 0) AS CountUnitsAtPalletLevel, Pack.ProductID AS ProductId, SupplierModule.SupplierId,
+  Product.Weight AS ProductWeight, Product.OrderUnitTypeID
+FROM [dbo].[Pack]
+  INNER JOIN [dbo].[Pallet] ON Pack.PalletID = Pallet.PalletId
+  INNER JOIN [dbo].[Product] ON Pack.ProductID = Product.ProductId
+  LEFT JOIN [dbo].[PalletType] ON Pallet.PalletTypeId = PalletType.PalletTypeID
+  LEFT JOIN [dbo].[HandlingUnit] ON Product.HandlingUnitId = HandlingUnit.HandlingUnitId
+  LEFT JOIN [dbo].[Planting] ON Pack.PlantingID = Planting.PlantingId
+  LEFT JOIN [dbo].[SupplierModule] ON Planting.SupplierModuleId = SupplierModule.SupplierModuleId
+WHERE Pack.DeletedDate > GETDATE() AND ISNULL(HandlingUnit.CountUnitsAtPalletLevel, 0) = 0
+GROUP BY Pallet.PalletId, Pallet.PalletNumber, Pallet.FacilityId, Pallet.PalletTypeId, PalletType.PalletTypeDescription, Pallet.PalletStatusId,
+  CAST(Pack.PackedOnDate AS DATE), ISNULL(HandlingUnit.CountUnitsAtPalletLevel, 0), Pack.ProductID, SupplierModule.SupplierId, Product.Weight,
+  Product.OrderUnitTypeID;
+GO
+CREATE VIEW [dbo].[vw_RolledUpPalletListForMarketStoreSale] AS
+SELECT Pallet.PalletId, Pallet.PalletNumber, Pallet.FacilityId, Pallet.PalletTypeId AS PalletTypeID, PalletType.PalletTypeDescription AS [Pallet Type],
+  Pallet.PalletStatusId AS PalletStatusID, COUNT(Pack.PackID) AS Units, CAST(Pack.PackedOnDate AS DATE) AS PackedDate, SUM(Pack.Weight) AS PackWeight,
+  HandlingUnit.CountUnitsAtPalletLevel, Pack.ProductID AS ProductId, SupplierModule.SupplierId, Product.Weight AS ProductWeight, Product.OrderUnitTypeID
+FROM [dbo].[Pack]
+  INNER JOIN [dbo].[Pallet] ON Pack.PalletID = Pallet.PalletId
+  INNER JOIN [dbo].[Product] ON Pack.ProductID = Product.ProductId
+  INNER JOIN [dbo].[HandlingUnit] ON Product.HandlingUnitId = HandlingUnit.HandlingUnitId
+  LEFT JOIN [dbo].[PalletType] ON Pallet.PalletTypeId = PalletType.PalletTypeID
+  LEFT JOIN [dbo].[Planting] ON Pack.PlantingID = Planting.PlantingId
+  LEFT JOIN [dbo].[SupplierModule] ON Planting.SupplierModuleId = SupplierModule.SupplierModuleId
+WHERE Pack.DeletedDate > GETDATE() AND HandlingUnit.CountUnitsAtPalletLevel = 1
+GROUP BY Pallet.PalletId, Pallet.PalletNumber, Pallet.FacilityId, Pallet.PalletTypeId, PalletType.PalletTypeDescription, Pallet.PalletStatusId,
+  CAST(Pack.PackedOnDate AS DATE), HandlingUnit.CountUnitsAtPalletLevel, Pack.ProductID, SupplierModule.SupplierId, Product.Weight,
+  Product.OrderUnitTypeID;
+GO
 -- #19 PrintOrderTaxInvoice (format 1: ReportHelper.CreateSalesInvoiceReport reads an exported despatch, as FinaliseOrder leaves
 -- it, through ReportDataFactory.GetDespatchSalesInvoiceDataSource): one row a sales invoice line of a despatch, with its
 -- invoice, order line, product, despatch, order, customer, delivery address, source facility and trader; the despatch's

@@ -55,7 +55,7 @@ Partial Public Class Pallet
 
 			' Largest pallets come first, so the fewest pallets are used to cover the order.
 			Dim supProdPackOrderedByUnits = From record In inventoryData
-			 Where record.NzInt("SupplierId") = supId AndAlso record.NzInt("ProductId") = proId AndAlso CDate(record("PackDate")) = pDate
+			 Where record.NzInt("SupplierId") = supId AndAlso record.NzInt("ProductId") = proId AndAlso CDate(record("PackedDate")) = pDate
 			 Order By record.NzDec("Units") Descending
 
 

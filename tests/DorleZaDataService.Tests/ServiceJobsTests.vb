@@ -258,6 +258,41 @@ Public Class ServiceJobsTests
     End Sub
 
     <Fact>
+    Public Sub TheCounterReportsProductsNotInStoreAndPricesTheirLines()
+        Dim productId As Integer
+        Dim despatchId As Integer = NewDespatch("D5", productId)
+        Dim orderId As Integer = CInt(_f.Sql("SELECT OrderID FROM dbo.Despatch WHERE DespatchID = @p0", despatchId))
+        Dim orderLineId As Integer = CInt(_f.Sql("SELECT OrderLineID FROM dbo.OrderLine WHERE OrderID = @p0", orderId))
+        ' A box of a grower's planting, packed today to the sale's line, on a pallet in store.
+        Dim supplierId = _f.Insert("Supplier", "SupplierCode, SupplierDescription", "S5", "Grower Five")
+        Dim moduleId = _f.Insert("SupplierModule", "SupplierId, SupplierModuleCode, SupplierModuleDescription", supplierId, "SM5", "Block Five")
+        Dim plantingId = _f.Insert("Planting", "SupplierModuleId, PlantingCode", moduleId, "PL5")
+        Dim palletId As Integer
+        NewPalletOfPacks(productId, 1, palletId)
+        _f.Sql("UPDATE dbo.Pack SET PlantingID = @p0, PackedOrderLineID = @p1 WHERE PalletID = @p2", plantingId, orderLineId, palletId)
+
+        ' The tablet asks for one unit of the grower's product packed tomorrow, at a price of its own.
+        Dim products As New DataTable("Products")
+        products.Columns.Add("ProductId", GetType(Integer))
+        products.Columns.Add("SupplierId", GetType(Integer))
+        products.Columns.Add("PackDate", GetType(Date))
+        products.Columns.Add("UnitQuantity", GetType(Decimal))
+        products.Columns.Add("Price", GetType(Decimal))
+        products.Columns.Add("Amount", GetType(Decimal))
+        products.Columns.Add("OrderLineID", GetType(Integer))
+        products.Columns.Add("ProductDescription", GetType(String))
+        products.Rows.Add(productId, supplierId, Today.AddDays(1), 1D, 5.25D, 5.25D, orderLineId, "Product D5")
+        Dim errMsg As String = ""
+        Dim unavailable As String() = Nothing
+        Dim answer As Byte() = _service.DespatchProducts(orderId, Util.GetCompressedDataTableBytes(products), errMsg, unavailable)
+        Assert.True(answer IsNot Nothing, errMsg)
+        Assert.Equal(productId, CInt(Util.GetDataTableFromCompressedBytes(answer).Rows(0)("ProductId")))
+        Assert.Equal($"There is currently no Product D5 in store for supplier S5 and pack date {Today.AddDays(1):dd/MM/yyyy}.", unavailable.Single())
+        Assert.Equal(5.25D, CDec(_f.Sql("SELECT PricePerUnit FROM dbo.OrderLine WHERE OrderLineID = @p0", orderLineId)))
+        Assert.Equal(0, CInt(_f.Sql("SELECT COUNT(*) FROM dbo.DespatchPack WHERE DespatchId = @p0", despatchId)))
+    End Sub
+
+    <Fact>
     Public Sub LocatedPalletsAreDespatchedTheirPlaceLeftAndThePalletsAboveMovedDown()
         Dim productId As Integer
         Dim despatchId As Integer = NewDespatch("D6", productId)

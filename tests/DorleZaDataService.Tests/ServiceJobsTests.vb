@@ -486,6 +486,31 @@ Public Class ServiceJobsTests
         Assert.Equal("PO-8B", CStr(_f.Sql("SELECT PONumber FROM dbo.[Order] WHERE OrderID = @p0", made.Id)))
     End Sub
 
+    <Fact>
+    Public Sub TheTabletFetchesTheProductsOfItsCustomersAndThenOnlyThoseChangedSince()
+        Dim customerId = _f.Insert("Customer", "CustomerCode, CustomerDescription, Blocked, EnableMobileOrders", "M3", "Mobile Customer Three", False, True)
+        Dim produceId = _f.Insert("Produce", "ProduceCode, ProduceDescription", "PM3", "Produce M3")
+        Dim productId = _f.Insert("Product", "ProductCode, ProductDescription, ProduceId, VarietyId, ProductColourId, GradeId, ProductSizeId, HandlingUnitId, " &
+            "PackTypeId, BrandID, ItemBrandId, FruitLabelId, DefaultOrderFacilityId", "PRM3", "Tablet product three", produceId,
+            _f.Insert("Variety", "VarietyCode, VarietyDescription, ProduceId", "VM3", "Variety M3", produceId),
+            _f.Insert("ProductColour", "ProductColourCode, ProductColourDescription, ProduceId", "CM3", "Colour M3", produceId),
+            _f.Insert("Grade", "GradeCode, GradeDescription", "GM3", "Grade M3"),
+            _f.Insert("ProductSize", "ProductSizeCode, ProductSizeDescription, ProduceId", "SM3", "Size M3", produceId),
+            _f.Insert("HandlingUnit", "HandlingUnitCode, HandlingUnitDescription", "HM3", "Tray M3"),
+            _f.Insert("PackType", "PackTypeCode, PackTypeDescription", "TM3", "Pack type M3"),
+            _f.Insert("Brand", "BrandCode, BrandDescription", "BM3", "Brand M3"),
+            _f.Insert("ItemBrand", "ItemBrandCode, ItemBrandDescription", "IM3", "Item brand M3"),
+            _f.Insert("FruitLabel", "FruitLabelCode, FruitLabelDescription", "FM3", "Label M3"), _f.FacilityId())
+        _f.Insert("CustomerMobileProduct", "CustomerId, ProductId, SortOrder", customerId, productId, 1)
+
+        Dim product As MobileProductModel = _service.FetchMobileProducts(Nothing).Single(Function(m) m.Id = productId)
+        Assert.Equal(("PRM3", "BM3", "PH1"), (product.ProductCode, product.Brand.BrandCode, product.DefaultOrderFacility.FacilityCode))
+        ' Since its newest row's time stamp nothing of it has changed; a renamed brand sends it again.
+        Assert.DoesNotContain(_service.FetchMobileProducts(product.ConcurTimeStamp), Function(m) m.Id = productId)
+        _f.Sql("UPDATE dbo.Brand SET BrandDescription = 'Brand M3b' WHERE BrandCode = 'BM3'")
+        Assert.Equal("Brand M3b", _service.FetchMobileProducts(product.ConcurTimeStamp).Single(Function(m) m.Id = productId).Brand.BrandDescription)
+    End Sub
+
 #End Region
 
 #Region "Quality"

@@ -252,6 +252,67 @@ Public Class ServiceJobsTests
         Dim printerId = _f.Insert("Printer", "PrinterCode, PrinterDescription, NetworkShare", "TILL", "Till printer", "till")
         Assert.False(_service.PrintOrderTaxInvoice(orderId, printerId, 0, 2, errMsg))
         Assert.Equal("Please select valid Tax Invoice Format.", errMsg)
+        ' Format 1 makes the market store invoice of the finalised (exported) despatch, which goes to cloud printers only.
+        Assert.False(_service.PrintOrderTaxInvoice(orderId, printerId, 0, 1, errMsg))
+        Assert.Equal("Printer is not set up for cloud printing.", errMsg)
+    End Sub
+
+    <Fact>
+    Public Sub TheCounterReportsProductsNotInStoreAndPricesTheirLines()
+        Dim productId As Integer
+        Dim despatchId As Integer = NewDespatch("D5", productId)
+        Dim orderId As Integer = CInt(_f.Sql("SELECT OrderID FROM dbo.Despatch WHERE DespatchID = @p0", despatchId))
+        Dim orderLineId As Integer = CInt(_f.Sql("SELECT OrderLineID FROM dbo.OrderLine WHERE OrderID = @p0", orderId))
+        ' A box of a grower's planting, packed today to the sale's line, on a pallet in store.
+        Dim supplierId = _f.Insert("Supplier", "SupplierCode, SupplierDescription", "S5", "Grower Five")
+        Dim moduleId = _f.Insert("SupplierModule", "SupplierId, SupplierModuleCode, SupplierModuleDescription", supplierId, "SM5", "Block Five")
+        Dim plantingId = _f.Insert("Planting", "SupplierModuleId, PlantingCode", moduleId, "PL5")
+        Dim palletId As Integer
+        NewPalletOfPacks(productId, 1, palletId)
+        _f.Sql("UPDATE dbo.Pack SET PlantingID = @p0, PackedOrderLineID = @p1 WHERE PalletID = @p2", plantingId, orderLineId, palletId)
+
+        ' The tablet asks for one unit of the grower's product packed tomorrow, at a price of its own.
+        Dim products As New DataTable("Products")
+        products.Columns.Add("ProductId", GetType(Integer))
+        products.Columns.Add("SupplierId", GetType(Integer))
+        products.Columns.Add("PackDate", GetType(Date))
+        products.Columns.Add("UnitQuantity", GetType(Decimal))
+        products.Columns.Add("Price", GetType(Decimal))
+        products.Columns.Add("Amount", GetType(Decimal))
+        products.Columns.Add("OrderLineID", GetType(Integer))
+        products.Columns.Add("ProductDescription", GetType(String))
+        products.Rows.Add(productId, supplierId, Today.AddDays(1), 1D, 5.25D, 5.25D, orderLineId, "Product D5")
+        Dim errMsg As String = ""
+        Dim unavailable As String() = Nothing
+        Dim answer As Byte() = _service.DespatchProducts(orderId, Util.GetCompressedDataTableBytes(products), errMsg, unavailable)
+        Assert.True(answer IsNot Nothing, errMsg)
+        Assert.Equal(productId, CInt(Util.GetDataTableFromCompressedBytes(answer).Rows(0)("ProductId")))
+        Assert.Equal($"There is currently no Product D5 in store for supplier S5 and pack date {Today.AddDays(1):dd/MM/yyyy}.", unavailable.Single())
+        Assert.Equal(5.25D, CDec(_f.Sql("SELECT PricePerUnit FROM dbo.OrderLine WHERE OrderLineID = @p0", orderLineId)))
+        Assert.Equal(0, CInt(_f.Sql("SELECT COUNT(*) FROM dbo.DespatchPack WHERE DespatchId = @p0", despatchId)))
+    End Sub
+
+    <Fact>
+    Public Sub LocatedPalletsAreDespatchedTheirPlaceLeftAndThePalletsAboveMovedDown()
+        Dim productId As Integer
+        Dim despatchId As Integer = NewDespatch("D6", productId)
+        Dim roomId As Integer, areaId As Integer, rowId As Integer
+        MakeRoom("MAP6", True, roomId, areaId, rowId)
+        Dim firstId As Integer, secondId As Integer
+        Dim first As String = NewPalletOfPacks(productId, 1, firstId)
+        Dim second As String = NewPalletOfPacks(productId, 1, secondId)
+        Dim errMsg As String = ""
+        ' Stacked in row R, column 1: the first at height 1, the second on it.
+        Assert.True(_service.MovePalletsToNewLocation(areaId, "R", "1", 1, New List(Of String) From {first}, errMsg, areaId, "R", "2", False, False), errMsg)
+        Assert.True(_service.MovePalletsToNewLocation(areaId, "R", "1", 2, New List(Of String) From {second}, errMsg, areaId, "R", "2", False, False), errMsg)
+
+        Assert.True(_service.DespatchLocatedPallets(despatchId, areaId, "R", "1", False, New List(Of String) From {first}, errMsg, True, "tablet"), errMsg)
+        Assert.Equal(CInt(PalletStatus.PalletStatusIndex.Despatched) & "/-1", CStr(_f.Sql("SELECT CONCAT(PalletStatusId, '/', LocationRoomAreaId) FROM dbo.Pallet WHERE PalletId = @p0", firstId)))
+        Assert.Equal(1, CInt(_f.Sql("SELECT COUNT(*) FROM dbo.DespatchPack WHERE DespatchId = @p0 AND PalletId = @p1", despatchId, firstId)))
+        Assert.Equal("1", CStr(_f.Sql("SELECT h.LocationHeightCode FROM dbo.Pallet p JOIN dbo.LocationHeight h ON h.LocationHeightId = p.LocationHeightId WHERE p.PalletId = @p0", secondId)))
+
+        Assert.False(_service.DespatchLocatedPallets(despatchId, areaId, "R", "1", False, New List(Of String) From {first}, errMsg, True, "tablet"))
+        Assert.Contains("already despatched", errMsg)
     End Sub
 
     ''' <summary>
@@ -425,6 +486,31 @@ Public Class ServiceJobsTests
         Assert.Equal("PO-8B", CStr(_f.Sql("SELECT PONumber FROM dbo.[Order] WHERE OrderID = @p0", made.Id)))
     End Sub
 
+    <Fact>
+    Public Sub TheTabletFetchesTheProductsOfItsCustomersAndThenOnlyThoseChangedSince()
+        Dim customerId = _f.Insert("Customer", "CustomerCode, CustomerDescription, Blocked, EnableMobileOrders", "M3", "Mobile Customer Three", False, True)
+        Dim produceId = _f.Insert("Produce", "ProduceCode, ProduceDescription", "PM3", "Produce M3")
+        Dim productId = _f.Insert("Product", "ProductCode, ProductDescription, ProduceId, VarietyId, ProductColourId, GradeId, ProductSizeId, HandlingUnitId, " &
+            "PackTypeId, BrandID, ItemBrandId, FruitLabelId, DefaultOrderFacilityId", "PRM3", "Tablet product three", produceId,
+            _f.Insert("Variety", "VarietyCode, VarietyDescription, ProduceId", "VM3", "Variety M3", produceId),
+            _f.Insert("ProductColour", "ProductColourCode, ProductColourDescription, ProduceId", "CM3", "Colour M3", produceId),
+            _f.Insert("Grade", "GradeCode, GradeDescription", "GM3", "Grade M3"),
+            _f.Insert("ProductSize", "ProductSizeCode, ProductSizeDescription, ProduceId", "SM3", "Size M3", produceId),
+            _f.Insert("HandlingUnit", "HandlingUnitCode, HandlingUnitDescription", "HM3", "Tray M3"),
+            _f.Insert("PackType", "PackTypeCode, PackTypeDescription", "TM3", "Pack type M3"),
+            _f.Insert("Brand", "BrandCode, BrandDescription", "BM3", "Brand M3"),
+            _f.Insert("ItemBrand", "ItemBrandCode, ItemBrandDescription", "IM3", "Item brand M3"),
+            _f.Insert("FruitLabel", "FruitLabelCode, FruitLabelDescription", "FM3", "Label M3"), _f.FacilityId())
+        _f.Insert("CustomerMobileProduct", "CustomerId, ProductId, SortOrder", customerId, productId, 1)
+
+        Dim product As MobileProductModel = _service.FetchMobileProducts(Nothing).Single(Function(m) m.Id = productId)
+        Assert.Equal(("PRM3", "BM3", "PH1"), (product.ProductCode, product.Brand.BrandCode, product.DefaultOrderFacility.FacilityCode))
+        ' Since its newest row's time stamp nothing of it has changed; a renamed brand sends it again.
+        Assert.DoesNotContain(_service.FetchMobileProducts(product.ConcurTimeStamp), Function(m) m.Id = productId)
+        _f.Sql("UPDATE dbo.Brand SET BrandDescription = 'Brand M3b' WHERE BrandCode = 'BM3'")
+        Assert.Equal("Brand M3b", _service.FetchMobileProducts(product.ConcurTimeStamp).Single(Function(m) m.Id = productId).Brand.BrandDescription)
+    End Sub
+
 #End Region
 
 #Region "Quality"
@@ -444,6 +530,10 @@ Public Class ServiceJobsTests
         Dim userId As Integer
         Dim fullName As String = ""
         Assert.True(qm.LoginToFreshPack("nobody", "wrong", errMsg, userId, fullName))
+        ' A pallet enquiry takes pallet numbers only.
+        Dim palletData As DataSet = Nothing
+        Assert.False(qm.PalletEnquiryDataSet("PAL-X", palletData, errMsg))
+        Assert.Equal("'PAL-X' is not valid Pallet Number.", errMsg)
     End Sub
 
     <Fact>
@@ -505,13 +595,36 @@ Public Class ServiceJobsTests
             _f.Insert("Pack", "PackNumber, ProductID, PackJobID, FacilityId, PackedOnDate", $"FS{i}", productId, jobId, _f.FacilityId(), Today)
         Next
 
+        ' The line's grader: a bin of the product tipped onto its packrun today, and a bin of waste packed on it (both bins'
+        ' packs were packed yesterday, so that they are not today's production).
+        Dim graderId = _f.Insert("Grader", "GraderCode, GraderDescription, FacilityId", "LINE9", "Line nine", _f.FacilityId())
+        _f.Insert("PackrunToGrader", "PackrunId, GraderId", CInt(run.ID), graderId)
+        Dim varietyId = _f.Insert("Variety", "VarietyCode, VarietyDescription", "V9", "Variety Nine")
+        _f.Sql("UPDATE dbo.Product SET VarietyId = @p0 WHERE ProductId = @p1", varietyId, productId)
+        Dim binId As Integer
+        Dim bin As String = _f.NewPallet(binId)
+        _f.Sql("UPDATE dbo.Pallet SET ProductId = @p0 WHERE PalletId = @p1", productId, binId)
+        _f.Insert("Pack", "PackNumber, ProductID, PackJobID, PalletID, PackStatusID, FacilityId, PackedOnDate", "FSB1", productId, jobId, binId,
+                  CInt(PackStatus.PackStatusIndex.Instore), _f.FacilityId(), Today.AddDays(-1))
+        Dim tipped As String = _service.TipBin(bin, CInt(run.ID), 0D, False, "scale1")
+        Assert.True(tipped = "", tipped)
+        Dim wasteGradeId = _f.Insert("Grade", "GradeCode, GradeDescription, IsWaste", "W9", "Waste", True)
+        Dim wasteId = _f.Insert("Product", "ProductCode, ProductDescription, GradeId", "PRW", "Waste", wasteGradeId)
+        Dim wasteJobId = _f.Insert("PackJob", "PackrunID, ProductID", CInt(run.ID), wasteId)
+        Dim wasteBinId As Integer
+        _f.NewPallet(wasteBinId)
+        _f.Insert("Pack", "PackNumber, ProductID, PackJobID, PalletID, FacilityId, PackedOnDate", "FSW1", wasteId, wasteJobId, wasteBinId, _f.FacilityId(), Today.AddDays(-1))
+
         Dim args As New DorleZa.DataExport.FreshShiftExportArgs With {.ProductionAreaCode = "LINE9", .StartDate = Today, .EndDate = Today.AddDays(1),
-            .ReturnInwardsQty = False, .ReturnRejectQty = False}
+            .ReturnInwardsQty = True, .ReturnRejectQty = True}
         Assert.True(fs.GetGraderProductionData(args), args.ErrMsg)
         Assert.Equal(6, args.ProductionQuantity)
         Dim line As DataRow = args.ProductionDs.Rows.Cast(Of DataRow).Single()
         Assert.Equal(CStr(_f.Sql("SELECT PackrunCode FROM dbo.Packrun WHERE PackrunId = @p0", CInt(run.ID))), line("ProductionReference"))
         Assert.Equal(6D, CDec(line("TECount")))
+        Assert.Equal(1, args.InwardsQuantity)
+        Assert.Equal("V9", args.InwardDs.Rows.Cast(Of DataRow).Single()("VarietyCode"))
+        Assert.Equal(1, args.RejectQuantity)
     End Sub
 
 #End Region

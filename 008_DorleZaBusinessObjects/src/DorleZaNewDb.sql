@@ -6152,3 +6152,92 @@ FROM [dbo].[Pack] pk
 WHERE plt.[IsBinPalletType] = 1 AND pa.[TippedPackrunId] > 0
 GROUP BY pk.[BatchId];
 GO
+-- #18 PrintPalletCard/PrintPalletCards (016 LabelGenerator's pallet card report: vw_CustomPalletCardData.ListAsDataTable): a
+-- pallet's card data, one row a pallet line (none: one row of the pallet), with its type, facility, room and row, receipt,
+-- harvest event and despatch, and each line's product (its group, variety, grade, size, produce, pack type, handling unit,
+-- brand, fruit label, colour, country of origin), batch and planting (its block, grower, marketer, growing method, season,
+-- seed batch, sub variety, table), pack job (packrun, market) and picker; columns no table holds NULL.
+CREATE VIEW [dbo].[vw_CustomPalletCardData] AS
+SELECT Pallet.PalletId, Pallet.PalletNumber, PalletType.PalletTypeCode, InwardsReceipt.Comment, PalletType.PalletTypeDescription,
+  Facility.FacilityCode, Facility.FacilityDescription, Facility.IpNumber, PalletLine.Quantity AS Units, PalletLine.PackDate AS PackedOnDate,
+  PalletLine.PackDate AS EarliestPackedOnDate, CAST(NULL AS NVARCHAR(50)) AS GTINEarliestPackDate, PalletLine.BestBeforeDate,
+  PalletLine.BestBeforeDate AS EarliestBestBeforeDate, PalletLine.DisplayUntilDate, Product.FruitPerPack,
+  CAST(NULL AS NVARCHAR(50)) AS CustomerBarcode, CAST(NULL AS NVARCHAR(50)) AS VendorNumber, Product.ProductCode, Product.ProductDescription,
+  ProductGroup.ProductGroupCode, ProductGroup.ProductGroupDescription, Batch.BatchCode, GrowingRegion.GrowingRegionDescription,
+  GrowingRegion.GrowingRegionCode, PackType.PackTypeCode, PackType.PackTypeDescription, HandlingUnit.HandlingUnitDescription,
+  HandlingUnit.HandlingUnitCode, Product.ExternalProductCode, Product.ExternalProductBarCode, Brand.BrandDescription, Product.LabelProductText,
+  Product.Weight, PalletLine.HarvestDate, Brand.BrandCode, Variety.VarietyDescription, Variety.VarietyCode, Produce.ProduceCode,
+  Grade.GradeDescription, Grade.GradeCode, ProductSize.ProductSizeDescription, ProductSize.ProductSizeCode, Produce.ProduceDescription,
+  CAST(NULL AS NVARCHAR(100)) AS CustomerProductDescription, CAST(NULL AS NVARCHAR(50)) AS CustomerProductNumber, Despatch.DespatchRef,
+  Despatch.ConsignmentNo, Despatch.EstimatedArrivalDate, [Order].OrderNumber, [Order].PONumber, CAST(NULL AS NVARCHAR(50)) AS GTINCode,
+  Pallet.FullPalletNumber, CAST(NULL AS NVARCHAR(50)) AS TrimPalletNumber, Customer.CustomerCode, Customer.CustomerDescription,
+  SupplierModule.SupplierModuleDescription, SupplierModule.SupplierModuleCode, SupplierModule.HPin AS SupplierModuleHPin,
+  CAST(NULL AS NVARCHAR(50)) AS BlockDate, CAST(NULL AS NVARCHAR(50)) AS GTINRaw, Supplier.SupplierCode, Planting.Hpin AS [Planting Hpin],
+  Planting.PlantingCode, Supplier.SupplierDescription, Supplier.HPin AS [Supplier Hpin], Marketer.MarketerCode, Marketer.MarketerDescription,
+  Marketer.MarketerAddress, SupplierModule.SupplierModuleAddress, InwardsReceipt.ReceiptedDate, InwardsReceipt.InwardsReceiptNumber,
+  InwardsReceipt.ExternalLoadNumber, InwardsReceipt.ExternalLoadRef, Packrun.PackrunCode, CAST(NULL AS NVARCHAR(50)) AS PackrunQCLot,
+  [Order].DespatchDocComment, Supplier.PropertyNumber, CAST(NULL AS NVARCHAR(50)) AS SupplierAlias, CAST(NULL AS NVARCHAR(500)) AS AddressSingleLine,
+  Despatch.DespatchDate, Produce.ScientificName, PalletLine.Weight AS ActualPackWeight, DespatchPallet.DespatchPalletId, PackJob.PackrunID AS PackrunId,
+  CAST(NULL AS NVARCHAR(500)) AS ExcludedMarkets, CAST(NULL AS NVARCHAR(50)) AS WeightOrQuantity, CAST(NULL AS NVARCHAR(50)) AS WeightOrQuantityHU,
+  CAST(NULL AS NVARCHAR(500)) AS FormattedAddress, CAST(NULL AS NVARCHAR(50)) AS AllocatedOrder, CAST(NULL AS NVARCHAR(100)) AS AllocatedCustomerDescription,
+  CAST(NULL AS NVARCHAR(50)) AS AllocatedTransportCode, CAST(NULL AS NVARCHAR(100)) AS AllocatedTransportCompany, Product.Weight AS SpecWeight,
+  Product.ReportingUnitID, CAST(NULL AS NVARCHAR(50)) AS TransportCompanyCode, CAST(NULL AS NVARCHAR(100)) AS TransportCompanyDescription,
+  LocationRoom.LocationRoomCode AS Room, LocationRow.LocationRowCode AS [Row], Pallet.LocationColumn AS [Column], CAST(NULL AS NVARCHAR(100)) AS CareOf,
+  Product.CustomLabelText, CAST(NULL AS NVARCHAR(500)) AS GardeLinAddress, CAST(NULL AS NVARCHAR(100)) AS CityTown, GrowingMethod.Code AS GrowingMethodCode,
+  GrowingMethod.Description AS GrowingMethodDescription, PalletLine.HarvestDate AS PackHarvestDate, PalletLine.HarvestDate AS EarliestHarvestDate,
+  HarvestEvent.HarvestEventCode, HarvestEvent.BinCardComment, SeedBatch.SeedBatchCode, SubVariety.SubVarietyCode, SubVariety.SubVarietyDescription,
+  PlantingTable.PlantingTableCode, Market.MarketCode AS PackjobMarketCode, Market.MarketDescription AS PackjobMarketDescription,
+  Planting.CertifiedSMUTFree AS CertifiedSmutFree, Planting.SMUTCertNumber, Picker.PickerCode, Picker.FirstName AS PickerFirstName,
+  Picker.LastName AS PickerLastName, Supplier.NzGapNumber, Supplier.NzGapExpiryDate, StorageType.StorageTypeCode, StorageType.StorageTypeDescription,
+  PickType.PickTypeCode, PickType.PickTypeDescription, InwardsReceipt.ReceiptedDate AS LatestReceiptedDate, Pallet.AlternatePalletNumber,
+  FruitLabel.FruitLabelCode, FruitLabel.FruitLabelDescription, FruitLabel.PLU AS FruitLabelPLU, FruitLabel.Databar AS FruitLabelDatabar,
+  CAST(NULL AS NVARCHAR(50)) AS GTINRawPackrun, CAST(NULL AS NVARCHAR(50)) AS GTINCodePackrun, CAST(NULL AS NVARCHAR(50)) AS GTINCodeDespatchDate,
+  CAST(NULL AS NVARCHAR(50)) AS GTINRawDespatchDate, CountryOfOrigin.CountryOfOriginCode, CountryOfOrigin.CountryOfOriginDescription,
+  CAST(NULL AS INT) AS InwardsQuantity, Season.SeasonCode, Region.RegionCode, Region.RegionDescription, CAST(NULL AS DATETIME) AS ReceiptedEarliestPackDate,
+  Product.TCE AS ProductTCE, ProductColour.ProductColourCode, ProductColour.ProductColourDescription, InwardsReceipt.PickTypeId AS ReceiptPickTypeId,
+  ReceiptPickType.PickTypeCode AS ReceiptPickTypeCode, ReceiptPickType.PickTypeDescription AS ReceiptPickTypeDescription, HandlingUnit.FillByWeight,
+  Facility.LabelAddressText AS FacilityLabelAddressText
+FROM [dbo].[Pallet]
+  LEFT JOIN [dbo].[PalletLine] ON PalletLine.PalletId = Pallet.PalletId
+  LEFT JOIN [dbo].[PalletType] ON Pallet.PalletTypeId = PalletType.PalletTypeID
+  LEFT JOIN [dbo].[Facility] ON Pallet.FacilityId = Facility.FacilityId
+  LEFT JOIN [dbo].[Region] ON Facility.RegionId = Region.RegionId
+  LEFT JOIN [dbo].[LocationRoom] ON Pallet.LocationRoomId = LocationRoom.LocationRoomId
+  LEFT JOIN [dbo].[LocationRow] ON Pallet.LocationRowId = LocationRow.LocationRowId
+  LEFT JOIN [dbo].[StorageType] ON Pallet.StorageTypeId = StorageType.StorageTypeId
+  LEFT JOIN [dbo].[PickType] ON Pallet.PickTypeId = PickType.PickTypeId
+  LEFT JOIN [dbo].[HarvestEvent] ON Pallet.HarvestEventId = HarvestEvent.HarvestEventId
+  LEFT JOIN [dbo].[InwardsReceipt] ON Pallet.InwardsReceiptId = InwardsReceipt.InwardsReceiptId
+  LEFT JOIN [dbo].[PickType] ReceiptPickType ON InwardsReceipt.PickTypeId = ReceiptPickType.PickTypeId
+  LEFT JOIN [dbo].[DespatchPallet] ON DespatchPallet.PalletId = Pallet.PalletId
+  LEFT JOIN [dbo].[Despatch] ON DespatchPallet.DespatchId = Despatch.DespatchID
+  LEFT JOIN [dbo].[Order] ON Despatch.OrderID = [Order].OrderID
+  LEFT JOIN [dbo].[Customer] ON [Order].CustomerID = Customer.CustomerID
+  LEFT JOIN [dbo].[Product] ON PalletLine.ProductId = Product.ProductId
+  LEFT JOIN [dbo].[ProductGroup] ON Product.ProductGroupID = ProductGroup.ProductGroupID
+  LEFT JOIN [dbo].[Variety] ON Product.VarietyId = Variety.VarietyId
+  LEFT JOIN [dbo].[Grade] ON Product.GradeId = Grade.GradeId
+  LEFT JOIN [dbo].[ProductSize] ON Product.ProductSizeId = ProductSize.ProductSizeId
+  LEFT JOIN [dbo].[Produce] ON Product.ProduceId = Produce.ProduceId
+  LEFT JOIN [dbo].[PackType] ON Product.PackTypeId = PackType.PackTypeId
+  LEFT JOIN [dbo].[HandlingUnit] ON Product.HandlingUnitId = HandlingUnit.HandlingUnitId
+  LEFT JOIN [dbo].[Brand] ON Product.BrandID = Brand.BrandId
+  LEFT JOIN [dbo].[FruitLabel] ON Product.FruitLabelId = FruitLabel.FruitLabelId
+  LEFT JOIN [dbo].[ProductColour] ON Product.ProductColourId = ProductColour.ProductColourId
+  LEFT JOIN [dbo].[CountryOfOrigin] ON Product.CountryOfOriginId = CountryOfOrigin.CountryOfOriginId
+  LEFT JOIN [dbo].[Batch] ON PalletLine.BatchId = Batch.BatchId
+  LEFT JOIN [dbo].[Planting] ON Batch.PlantingId = Planting.PlantingId
+  LEFT JOIN [dbo].[SupplierModule] ON Planting.SupplierModuleId = SupplierModule.SupplierModuleId
+  LEFT JOIN [dbo].[Supplier] ON SupplierModule.SupplierId = Supplier.SupplierId
+  LEFT JOIN [dbo].[GrowingRegion] ON Supplier.GrowingRegionId = GrowingRegion.GrowingRegionId
+  LEFT JOIN [dbo].[Marketer] ON Supplier.MarketerId = Marketer.MarketerId
+  LEFT JOIN [dbo].[GrowingMethod] ON Planting.GrowingMethodId = GrowingMethod.GrowingMethodId
+  LEFT JOIN [dbo].[Season] ON Planting.SeasonId = Season.SeasonId
+  LEFT JOIN [dbo].[SeedBatch] ON Planting.SeedBatchId = SeedBatch.SeedBatchId
+  LEFT JOIN [dbo].[SubVariety] ON Planting.SubVarietyId = SubVariety.SubVarietyId
+  LEFT JOIN [dbo].[PlantingTable] ON Planting.PlantingTableId = PlantingTable.PlantingTableId
+  LEFT JOIN [dbo].[PackJob] ON PalletLine.PackJobId = PackJob.PackJobID
+  LEFT JOIN [dbo].[Packrun] ON PackJob.PackrunID = Packrun.PackrunId
+  LEFT JOIN [dbo].[Market] ON PackJob.MarketId = Market.MarketId
+  LEFT JOIN [dbo].[Picker] ON PalletLine.PickerId = Picker.PickerId;
+GO

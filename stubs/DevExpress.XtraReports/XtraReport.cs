@@ -733,7 +733,9 @@ namespace DevExpress.XtraReports.UI
     public class ReportPrintTool : IDisposable
     {
         public ReportPrintTool(IReport report) : this(report, true) { }
-        public ReportPrintTool(IReport report, bool createDocument) { Report = report; if (createDocument) report.CreateDocument(); }
+        // A report whose document exists (pages created, or merged in from other reports) keeps it, as a created document is
+        // what a print tool shows and prints.
+        public ReportPrintTool(IReport report, bool createDocument) { Report = report; if (createDocument && report.PrintingSystem.Pages.Count == 0) report.CreateDocument(); }
         public IReport Report { get; }
         public PrintingSystemBase PrintingSystem { get { return Report.PrintingSystem; } }
         void Ensure() { if (PrintingSystem.Pages.Count == 0) Report.CreateDocument(); }

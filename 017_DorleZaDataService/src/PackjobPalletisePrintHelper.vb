@@ -209,7 +209,8 @@ Public Class PackjobPalletisePrintHelper
                     locPack.OpenRecordByPackNumber(packNumber)
                     packs.Add(locPack)
                 Next
-                result = LabelGenerator.CreateLabel(packs.Select(Function(x) CInt(x.ID)).ToList(), printingStationArea.Printer, sysArgs)
+                ' The job's label type, which the StarNet (TCP) label needs for its template; a report label's layout is the same one.
+                result = LabelGenerator.CreateLabel(packs.Select(Function(x) CInt(x.ID)).ToList(), printingStationArea.Printer, sysArgs, labelType:=packJob.LabelType)
                 If result.Result <> MethodResultStatus.Success Then sysArgs.LogError(result.ErrorMessage)
 
             End If

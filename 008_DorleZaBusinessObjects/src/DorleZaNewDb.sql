@@ -6241,3 +6241,124 @@ FROM [dbo].[Pallet]
   LEFT JOIN [dbo].[Market] ON PackJob.MarketId = Market.MarketId
   LEFT JOIN [dbo].[Picker] ON PalletLine.PickerId = Picker.PickerId;
 GO
+-- #18 PrintInnerLabels (016 LabelGenerator.PrintInnerLabels/PrintCustomerLabels: vw_CustomLabelData.GetLabelDesignerData, the
+-- label fields): a pack's label data, one row a pack, with its product (and its lookups), pack job (its order line's order,
+-- customer and customer group, market, grader, its order line's product and that product's lookups), packrun, batch and
+-- planting (block, grower, marketer, growing region and method, season, seed batch, sub variety and its group, table),
+-- facility and packer, pallet and temp pallet (its receipt, its despatch's order, source facility and marketer), picker and
+-- printing station; a pack job's order dates the empty date without an order (GetLabelDesignerData clears that date); columns
+-- no table holds NULL.
+CREATE VIEW [dbo].[vw_CustomLabelData] AS
+SELECT Pack.PackID, Pack.PackNumber, Pack.PackedOnDate, Pack.BestBeforeDate, Pack.DisplayUntilDate, Product.FruitPerPack,
+  CAST(NULL AS NVARCHAR(50)) AS CustomerBarcode, CustomerGroup.VendorNumber, Facility.FacilityCode, Product.ProductCode, Product.ProductDescription,
+  Batch.BatchCode, Produce.ProduceCode, ProductSize.ProductSizeCode, ProductSize.ProductSizeDescription, Grade.GradeCode, Grade.GradeDescription,
+  Produce.ProduceDescription, Facility.FacilityDescription, Variety.VarietyCode, Variety.VarietyDescription, Facility.IpNumber, Batch.HarvestDate,
+  Product.Weight, Product.LabelProductText, Brand.BrandCode, Brand.BrandDescription, Product.ExternalProductBarCode, Product.ExternalProductCode,
+  Packrun.PackrunCode, PackJob.PackrunID AS PackrunId, Grader.GraderCode, Grader.GraderDescription, HandlingUnit.HandlingUnitCode,
+  HandlingUnit.HandlingUnitDescription, HandlingUnitType.HandlingUnitTypeDescription, PackType.PackTypeDescription, PackType.PackTypeCode,
+  GrowingRegion.GrowingRegionCode, GrowingRegion.GrowingRegionDescription, Facility.LabelAddressText, Pack.PalletID,
+  CAST(NULL AS NVARCHAR(100)) AS CustomerProductDescription, SupplierModule.SupplierModuleCode, SupplierModule.SupplierModuleDescription,
+  SupplierModule.HPin AS SupplierModuleHPin, Planting.PlantingCode, CAST(NULL AS NVARCHAR(500)) AS PackerLabelAddressText, Product.ProductOf AS ProductOfText,
+  CAST(NULL AS NVARCHAR(50)) AS CustomerProductNumber, Planting.Hpin, [Order].OrderNumber, Customer.CustomerCode, Customer.CustomerDescription,
+  Marketer.MarketerCode, Marketer.MarketerDescription, Marketer.MarketerAddress, SupplierModule.SupplierModuleAddress, [Order].PONumber,
+  CAST(NULL AS NVARCHAR(500)) AS ExtraText, Product.LargeText, CAST(NULL AS NVARCHAR(100)) AS Grower, CAST(NULL AS NVARCHAR(500)) AS GrowerDetail,
+  Supplier.PropertyNumber, Product.ExportLabelCode, CAST(NULL AS NVARCHAR(10)) AS JulianPackDate, ProductSize.MMCount, Supplier.SupplierCode,
+  Supplier.SupplierDescription, Supplier.HPin AS SupplierHpin, CAST(NULL AS NVARCHAR(50)) AS [Product GS1 No Barcode],
+  CAST(NULL AS NVARCHAR(50)) AS [Product GS1 No Barcode Readable], Pack.Weight AS PackWeight, CAST(NULL AS NVARCHAR(50)) AS WeightOrQuantity,
+  Despatch.DespatchDate, Despatch.EstimatedArrivalDate, PackJob.HarvestDate AS PackJobHarvestDate, PackJob.ICANumber, PackJob.CustomLabelText,
+  GrowingMethod.Code AS GrowingMethodCode, GrowingMethod.Description AS GrowingMethodDescription, Pack.HarvestDate AS PackHarvestDate,
+  CAST(NULL AS NVARCHAR(50)) AS AvoPickCode, Pallet.PalletNumber, TempPallet.PalletNumber AS TempPalletNumber, Picker.PickerCode,
+  Picker.FirstName AS PickerFirstName, Picker.LastName AS PickerLastName, Picker.PayrollCode AS PickerPayrollCode, CAST(NULL AS NVARCHAR(50)) AS PackrunQCLot,
+  ProductColour.ProductColourCode, ProductColour.ProductColourDescription, Pack.SequenceNumber, CAST(NULL AS NVARCHAR(50)) AS AvoPackDate,
+  CAST(NULL AS NVARCHAR(50)) AS SizeOrCount, Packer.PackerCode, CustomerGroup.LabelAddressText AS CustomerGroupLabelAddressText, SeedBatch.SeedBatchCode,
+  SubVariety.SubVarietyCode, SubVariety.SubVarietyDescription, SubVarietyGroup.SubVarietyGroupCode, SubVarietyGroup.SubVarietyGroupDescription,
+  PlantingTable.PlantingTableCode, Market.MarketCode AS PackjobMarketCode, Market.MarketDescription AS PackjobMarketDescription,
+  Planting.CertifiedSMUTFree AS CertifiedSmutFree, Planting.SMUTCertNumber, PrintingStation.PrintingStationName AS PrintingStation, SeedBatch.GerminationDate,
+  CAST(NULL AS DATETIME) AS SeedBatchPlantingDatePutOut, SeedBatch.SeedingDate, SeedBatch.QuantityPutOut, SeedBatch.QuantitySeeded, SeedBatch.PutOutBy,
+  PrintingStationArea.PrintingStationAreaName, COALESCE([Order].OrderDate, CAST('20991231' AS DATETIME)) AS PackJobOrderDate,
+  COALESCE([Order].RequiredDate, CAST('20991231' AS DATETIME)) AS PackJobOrderRequiredBy, CAST(NULL AS NVARCHAR(50)) AS SeedBatchRoomCode,
+  CAST(NULL AS NVARCHAR(100)) AS SeedBatchRoomDescription, CAST(NULL AS NVARCHAR(50)) AS SeedBatchPlantingTable, OrderlineProduct.ProductCode AS OrderlineProductCode,
+  OrderlineProduct.ProductDescription AS OrderlineProductDescription, OrderlineHandlingUnit.HandlingUnitCode AS OrderlineHandlingUnitCode,
+  OrderlineHandlingUnit.HandlingUnitDescription AS OrderlineHandlingUnitDescription, OrderlineGrade.GradeCode AS OrderlineGradeCode,
+  OrderlineGrade.GradeDescription AS OrderlineGradeDescription, OrderlineSize.ProductSizeCode AS OrderlineSizeCode,
+  OrderlineSize.ProductSizeDescription AS OrderlineSizeDescription, OrderlineProduce.ProduceCode AS OrderlineProduceCode,
+  OrderlineProduce.ProduceDescription AS OrderlineProduceDescription, OrderlineVariety.VarietyCode AS OrderlineVarietyCode,
+  OrderlineVariety.VarietyDescription AS OrderlineVarietyDescription, OrderlinePackType.PackTypeCode AS OrderlinePackTypeCode,
+  OrderlinePackType.PackTypeDescription AS OrderlinePackTypeDescription, OrderlineBrand.BrandCode AS OrderlineBrandCode,
+  OrderlineBrand.BrandDescription AS OrderlineBrandDescription, OrderlineColour.ProductColourCode AS OrderlineColourCode,
+  OrderlineColour.ProductColourDescription AS OrderlineColourDescription, OrderlineProduct.CustomLabelText AS OrderlineCustomLabelText,
+  OrderlineProduct.LargeText AS OrderlineLargeText, OrderlineGrowingMethod.Code AS OrderlineGrowingMethodCode,
+  OrderlineGrowingMethod.Description AS OrderlineGrowingMethodDescription, OrderlineProduct.TCE AS OrderlineTCE, OrderlineProduct.Weight AS OrderlineWeight,
+  OrderlineProduct.FruitPerPack AS OrderlineCount, OrderlineProduct.LabelProductText AS OrderlineLabelProductText,
+  OrderlineProduct.ExternalProductCode AS OrderlineExternalProductCode, OrderlineProduct.ExternalProductBarCode AS OrderlineExternalProductBarCode,
+  OrderlineProduct.BestBeforeDays AS OrderlineBestBeforeDays, OrderlineProduct.DisplayUntilDays AS OrderlineDisplayUntilDays,
+  OrderlineProduct.ProductOf AS OrderlineProductOf, FruitLabel.FruitLabelCode, FruitLabel.FruitLabelDescription, FruitLabel.PLU AS FruitLabelPLU,
+  FruitLabel.Databar AS FruitLabelDatabar, ItemBrand.ItemBrandCode, ItemBrand.ItemBrandDescription, CAST(NULL AS NVARCHAR(50)) AS GTINRawPackrun,
+  CAST(NULL AS NVARCHAR(50)) AS GTINCodePackrun, CountryOfOrigin.CountryOfOriginCode, CountryOfOrigin.CountryOfOriginDescription, Season.SeasonCode,
+  CAST(NULL AS NVARCHAR(50)) AS LIDLLotHyphenated, CAST(NULL AS NVARCHAR(50)) AS LIDLLot, Packrun.StartDateTime AS PackrunStartDate,
+  InwardsReceipt.ExternalLoadNumber, InwardsReceipt.ExternalLoadRef, CAST(NULL AS NVARCHAR(50)) AS PackAlias, Supplier.NzGapNumber, Supplier.NzGapExpiryDate,
+  Packrun.ProductionArea, DespatchOrder.OrderDate AS DespatchOrderDate, DespatchFacility.FacilityCode AS DespatchFacilityCode,
+  DespatchFacility.FacilityDescription AS DespatchFacilityDescription, InwardsReceipt.InwardsReceiptNumber,
+  DespatchFacility.LabelAddressText AS DespatchLabelAddressText, DespatchMarketer.MarketerCode AS DespatchMarketerCode,
+  DespatchMarketer.MarketerDescription AS DespatchMarketerDescription, DespatchMarketer.MarketerAddress AS DespatchMarketerAddress,
+  DespatchOrder.PONumber AS DespatchPONumber, DespatchCustomerGroup.VendorNumber AS DespatchVendorNumber
+FROM [dbo].[Pack]
+  LEFT JOIN [dbo].[Product] ON Pack.ProductID = Product.ProductId
+  LEFT JOIN [dbo].[Variety] ON Product.VarietyId = Variety.VarietyId
+  LEFT JOIN [dbo].[Grade] ON Product.GradeId = Grade.GradeId
+  LEFT JOIN [dbo].[ProductSize] ON Product.ProductSizeId = ProductSize.ProductSizeId
+  LEFT JOIN [dbo].[Produce] ON Product.ProduceId = Produce.ProduceId
+  LEFT JOIN [dbo].[PackType] ON Product.PackTypeId = PackType.PackTypeId
+  LEFT JOIN [dbo].[HandlingUnit] ON Product.HandlingUnitId = HandlingUnit.HandlingUnitId
+  LEFT JOIN [dbo].[HandlingUnitType] ON HandlingUnit.HandlingUnitTypeId = HandlingUnitType.HandlingUnitTypeId
+  LEFT JOIN [dbo].[Brand] ON Product.BrandID = Brand.BrandId
+  LEFT JOIN [dbo].[ProductColour] ON Product.ProductColourId = ProductColour.ProductColourId
+  LEFT JOIN [dbo].[FruitLabel] ON Product.FruitLabelId = FruitLabel.FruitLabelId
+  LEFT JOIN [dbo].[ItemBrand] ON Product.ItemBrandId = ItemBrand.ItemBrandId
+  LEFT JOIN [dbo].[CountryOfOrigin] ON Product.CountryOfOriginId = CountryOfOrigin.CountryOfOriginId
+  LEFT JOIN [dbo].[PackJob] ON Pack.PackJobID = PackJob.PackJobID
+  LEFT JOIN [dbo].[Packrun] ON PackJob.PackrunID = Packrun.PackrunId
+  LEFT JOIN [dbo].[Grader] ON PackJob.GraderId = Grader.GraderId
+  LEFT JOIN [dbo].[Market] ON PackJob.MarketId = Market.MarketId
+  LEFT JOIN [dbo].[CustomerGroup] ON PackJob.CustomerGroupId = CustomerGroup.CustomerGroupID
+  LEFT JOIN [dbo].[OrderLine] ON PackJob.OrderLineID = OrderLine.OrderLineID
+  LEFT JOIN [dbo].[Order] ON OrderLine.OrderID = [Order].OrderID
+  LEFT JOIN [dbo].[Customer] ON [Order].CustomerID = Customer.CustomerID
+  LEFT JOIN [dbo].[Product] OrderlineProduct ON OrderLine.ProductID = OrderlineProduct.ProductId
+  LEFT JOIN [dbo].[HandlingUnit] OrderlineHandlingUnit ON OrderlineProduct.HandlingUnitId = OrderlineHandlingUnit.HandlingUnitId
+  LEFT JOIN [dbo].[Grade] OrderlineGrade ON OrderlineProduct.GradeId = OrderlineGrade.GradeId
+  LEFT JOIN [dbo].[ProductSize] OrderlineSize ON OrderlineProduct.ProductSizeId = OrderlineSize.ProductSizeId
+  LEFT JOIN [dbo].[Produce] OrderlineProduce ON OrderlineProduct.ProduceId = OrderlineProduce.ProduceId
+  LEFT JOIN [dbo].[Variety] OrderlineVariety ON OrderlineProduct.VarietyId = OrderlineVariety.VarietyId
+  LEFT JOIN [dbo].[PackType] OrderlinePackType ON OrderlineProduct.PackTypeId = OrderlinePackType.PackTypeId
+  LEFT JOIN [dbo].[Brand] OrderlineBrand ON OrderlineProduct.BrandID = OrderlineBrand.BrandId
+  LEFT JOIN [dbo].[ProductColour] OrderlineColour ON OrderlineProduct.ProductColourId = OrderlineColour.ProductColourId
+  LEFT JOIN [dbo].[GrowingMethod] OrderlineGrowingMethod ON OrderlineProduct.GrowingMethodId = OrderlineGrowingMethod.GrowingMethodId
+  LEFT JOIN [dbo].[Batch] ON Pack.BatchId = Batch.BatchId
+  LEFT JOIN [dbo].[Planting] ON Pack.PlantingID = Planting.PlantingId
+  LEFT JOIN [dbo].[SupplierModule] ON Planting.SupplierModuleId = SupplierModule.SupplierModuleId
+  LEFT JOIN [dbo].[Supplier] ON SupplierModule.SupplierId = Supplier.SupplierId
+  LEFT JOIN [dbo].[GrowingRegion] ON Supplier.GrowingRegionId = GrowingRegion.GrowingRegionId
+  LEFT JOIN [dbo].[Marketer] ON Supplier.MarketerId = Marketer.MarketerId
+  LEFT JOIN [dbo].[GrowingMethod] ON Planting.GrowingMethodId = GrowingMethod.GrowingMethodId
+  LEFT JOIN [dbo].[Season] ON Planting.SeasonId = Season.SeasonId
+  LEFT JOIN [dbo].[SeedBatch] ON Planting.SeedBatchId = SeedBatch.SeedBatchId
+  LEFT JOIN [dbo].[SubVariety] ON Planting.SubVarietyId = SubVariety.SubVarietyId
+  LEFT JOIN [dbo].[SubVarietyGroup] ON SubVariety.SubVarietyGroupId = SubVarietyGroup.SubVarietyGroupId
+  LEFT JOIN [dbo].[PlantingTable] ON Planting.PlantingTableId = PlantingTable.PlantingTableId
+  LEFT JOIN [dbo].[Facility] ON Pack.FacilityId = Facility.FacilityId
+  LEFT JOIN [dbo].[Packer] ON Facility.PackerId = Packer.PackerId
+  LEFT JOIN [dbo].[Pallet] ON Pack.PalletID = Pallet.PalletId
+  LEFT JOIN [dbo].[Pallet] TempPallet ON Pack.TempPalletId = TempPallet.PalletId
+  LEFT JOIN [dbo].[InwardsReceipt] ON Pallet.InwardsReceiptId = InwardsReceipt.InwardsReceiptId
+  LEFT JOIN [dbo].[DespatchPallet] ON DespatchPallet.PalletId = Pallet.PalletId
+  LEFT JOIN [dbo].[Despatch] ON DespatchPallet.DespatchId = Despatch.DespatchID
+  LEFT JOIN [dbo].[Order] DespatchOrder ON Despatch.OrderID = DespatchOrder.OrderID
+  LEFT JOIN [dbo].[Customer] DespatchCustomer ON DespatchOrder.CustomerID = DespatchCustomer.CustomerID
+  LEFT JOIN [dbo].[CustomerGroup] DespatchCustomerGroup ON DespatchCustomer.CustomerGroupID = DespatchCustomerGroup.CustomerGroupID
+  LEFT JOIN [dbo].[Facility] DespatchFacility ON Despatch.SourceFacilityId = DespatchFacility.FacilityId
+  LEFT JOIN [dbo].[Marketer] DespatchMarketer ON DespatchOrder.MarketerId = DespatchMarketer.MarketerId
+  LEFT JOIN [dbo].[Picker] ON Pack.PickerId = Picker.PickerId
+  LEFT JOIN [dbo].[PrintingStationArea] ON Pack.PrintingStationAreaId = PrintingStationArea.PrintingStationAreaId
+  LEFT JOIN [dbo].[PrintingStation] ON PrintingStationArea.PringtingStationId = PrintingStation.PrintingStationID;
+GO

@@ -643,7 +643,9 @@ namespace DevExpress.XtraReports.UI
         public void SaveLayout(string path) { LayoutXml.Save(this).Save(path); }
         public void SaveLayoutToXml(Stream stream) { SaveLayout(stream); }
         public void SaveLayoutToXml(string path) { SaveLayout(path); }
-        public void LoadLayout(Stream stream) { LayoutXml.Load(this, XDocument.Load(stream)); }
+        // A layout stream already read to its end is read again from its start: LabelGenerator loads one layout stream into each
+        // copy of a label or pallet card.
+        public void LoadLayout(Stream stream) { if (stream.CanSeek && stream.Position >= stream.Length) stream.Position = 0; LayoutXml.Load(this, XDocument.Load(stream)); }
         public void LoadLayout(string path) { LayoutXml.Load(this, XDocument.Load(path)); }
         public void LoadLayoutFromXml(Stream stream) { LoadLayout(stream); }
         public void LoadLayoutFromXml(Stream stream, bool loadState) { LoadLayout(stream); }

@@ -119,6 +119,46 @@ Partial Public Class HostedServiceTests
     End Sub
 
     <Fact>
+    Public Sub InnerLabelsOfAPackJobPrintItsQuantityOnTheSecondaryPrinterAndAJobWithoutALabelTypeIsRefused()
+        Dim args = _host.App.SysArgs
+        Dim inner As String = IO.Path.Combine(IO.Path.GetTempPath(), $"{_host.Catalog}inner")
+        IO.Directory.CreateDirectory(inner)
+        Try
+            ' A station area whose secondary printer names a folder, and a job of two inner labels of a label type that prints its packrun.
+            Dim printer As New Printer(args) With {.PrinterCode = "PI1", .PrinterDescription = "Inner labels", .NetworkShare = inner,
+                .PrinterTypeId = PrinterType.PrinterTypeIndex.Driver}
+            HostedServiceFixture.Succeeded(printer.SaveRecord())
+            Dim layout = <Control Type="DevExpress.XtraReports.UI.XtraReport">
+                             <Control Type="DevExpress.XtraReports.UI.DetailBand" Name="Detail">
+                                 <Control Type="DevExpress.XtraReports.UI.XRLabel" Name="Run">
+                                     <Binding Property="Text" DataMember="PackrunCode" FormatString="Packrun {0}"/>
+                                 </Control>
+                             </Control>
+                         </Control>
+            Dim labelType As New LabelType(args) With {.LabelTypeDescription = "Inner bag", .LayoutDefinition = Convert.ToBase64String(Text.Encoding.UTF8.GetBytes(layout.ToString()))}
+            HostedServiceFixture.Succeeded(labelType.SaveRecord())
+            Dim job As PackJob = NewPackJob()
+            job.SecondaryLabelTypeId = CInt(labelType.ID)
+            job.InnerLabelQuantity = 2
+            HostedServiceFixture.Succeeded(job.SaveRecord())
+            Dim area As New PrintingStationArea(args) With {.PrintingStationAreaName = "Inner bags", .SecondaryPrinterId = CInt(printer.ID)}
+            HostedServiceFixture.Succeeded(area.SaveRecord())
+            Dim run As New Packrun(args)
+            HostedServiceFixture.Succeeded(run.OpenRecord(job.PackrunId))
+
+            Dim errMsg As String = ""
+            Assert.True(_host.Service.PrintInnerLabels(CInt(area.ID), CInt(job.ID), 1, False, errMsg), errMsg)
+            Dim printed As String = Assert.Single(NewFiles(inner, {}, 1))
+            Assert.Equal(2, printed.Split({$"Packrun {run.DescriptionField}"}, StringSplitOptions.None).Length - 1)
+
+            Assert.False(_host.Service.PrintInnerLabels(CInt(area.ID), CInt(NewPackJob().ID), 1, True, errMsg))
+            Assert.StartsWith("System.Exception: Unable to open Label Type record:", errMsg)
+        Finally
+            IO.Directory.Delete(inner, True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AHandHeldScansAPackOntoAPalletAndIsRefusedAnUnknownPack()
         Dim args = _host.App.SysArgs
         Dim errMsg As String = "", pack As Pack = Nothing

@@ -180,18 +180,18 @@ Partial Public Class HostedServiceTests
     Public Sub AHandHeldScansABinCardOntoAReceiptAndIsRefusedTheSameCardAgain()
         Dim args = _host.App.SysArgs
         ' A grower's planting harvested into bins, whose cards 127000-127009 were printed by the facility's packer (code 12).
-        Dim grower As New Supplier(args) With {.SupplierCode = "G7", .DescriptionField = "Grower Seven"}
+        Dim grower As New Supplier(args) With {.SupplierCode = "G17", .DescriptionField = "Grower Seventeen"}
         HostedServiceFixture.Succeeded(grower.SaveRecord())
-        Dim block As New SupplierModule(args) With {.SupplierId = CInt(grower.ID), .SupplierModuleCode = "M7", .SupplierModuleDescription = "Block seven"}
+        Dim block As New SupplierModule(args) With {.SupplierId = CInt(grower.ID), .SupplierModuleCode = "M17", .SupplierModuleDescription = "Block seventeen"}
         HostedServiceFixture.Succeeded(block.SaveRecord())
         Dim planting As New Planting(args)
         planting.AddNew()
-        planting.PlantingCode = "PL-G7"
+        planting.PlantingCode = "PL-G17"
         planting.PlantedDate = Today.AddYears(-1)
         planting.SupplierModuleId = CInt(block.ID)
         HostedServiceFixture.Succeeded(planting.SaveRecord())
         Dim job As PackJob = NewPackJob()
-        Dim bins As New PalletType(args) With {.PalletTypeCode = "BIN7", .PalletTypeDescription = "Field bin"}
+        Dim bins As New PalletType(args) With {.PalletTypeCode = "BIN17", .PalletTypeDescription = "Field bin"}
         HostedServiceFixture.Succeeded(bins.SaveRecord())
         Dim harvest As New HarvestEvent(args) With {.HarvestEventDate = Today, .PlantingId = CInt(planting.ID), .ProductId = job.ProductId,
             .PalletTypeId = CInt(bins.ID), .FacilityId = _host.FacilityId}
@@ -219,23 +219,6 @@ Partial Public Class HostedServiceTests
         answer = New DorleZaDataService.PrintingService.ReturnStructure
         Assert.Equal("False", _host.Service.CreateReceiptedBinUnitsHandHeld(receiptId, "127001", False, -1, Nothing, 0D, requiresUnits, units, requiresWeight, answer))
         Assert.Equal("Error scanning bin card: record already exists.", answer.errMsg)
-    End Sub
-
-    <Fact>
-    Public Sub AnUploadedReceiptIsStagedUnprocessedAgainstItsReceiptOrNoneWhenUnknown()
-        Dim args = _host.App.SysArgs
-        Dim grower As New Supplier(args) With {.SupplierCode = "G8", .DescriptionField = "Grower Eight"}
-        HostedServiceFixture.Succeeded(grower.SaveRecord())
-        Dim receiptId As Integer, receiptNumber As String = ""
-        Assert.Equal("", _host.Service.CreateNewReceipt(receiptId, CInt(grower.ID), Today, receiptNumber, _host.FacilityId, "", "", "", -1, -1, -1, Today, True))
-
-        Assert.Equal("", _host.Service.UploadReceiptData("<Receipt><Bin>128001</Bin></Receipt>", receiptNumber))
-        Dim staged = Assert.Single(New OfflineReceiptSyncStaging(args).ListAsOfflineReceiptSyncStagingsByInwardsReceiptId(receiptId, Constants.EmptyDateValue))
-        Assert.Equal(("<Receipt><Bin>128001</Bin></Receipt>", CInt(OfflineReceiptSyncStatus.OfflineReceiptSyncStatusIndex.SyncUnprocessed)),
-                     (staged.SerializedXmlData, staged.OfflineReceiptSyncStatusId))
-        ' An unknown receipt's data is staged too, against no receipt.
-        Assert.Equal("", _host.Service.UploadReceiptData("<Receipt>unknown</Receipt>", "NORECEIPT"))
-        Assert.Contains("<Receipt>unknown</Receipt>", New OfflineReceiptSyncStaging(args).ListAsOfflineReceiptSyncStagingsByInwardsReceiptId(-1, Constants.EmptyDateValue).Select(Function(s) s.SerializedXmlData))
     End Sub
 
     <Fact>

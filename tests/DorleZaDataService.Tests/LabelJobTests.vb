@@ -245,6 +245,11 @@ Partial Public Class HostedServiceTests
         Assert.All(lines.AsEnumerable(), Sub(r) Assert.Equal(receipt.ReceiptNumber, CStr(r("ReceiptNumber"))))
         Assert.Equal({$"{cartons.ID}:100", $"{lids.ID}:50"}, lines.AsEnumerable().Select(Function(r) $"{r("PackagingMaterialId")}:{CDec(r("Quantity")):0}").OrderBy(Function(s) s))
 
+        ' The tablet's lists: the facility's recent receipts, the suppliers and the materials.
+        Assert.Contains(receiptId, _host.Service.FetchPackagingMaterialReceiptList(_host.FacilityId).AsEnumerable().Select(Function(r) CInt(r("ID"))))
+        Assert.Contains("PMS1", _host.Service.LoadPackagingMaterialSuppliers().AsEnumerable().Select(Function(r) CStr(r(1))))
+        Assert.Contains("LID18", _host.Service.LoadPackagingMaterials().AsEnumerable().Select(Function(r) CStr(r(1))))
+
         Assert.Equal("", _host.Service.DeletePackagingMaterial(receiptId, CInt(lids.ID)))
         Assert.Equal({CInt(cartons.ID)}, _host.Service.LoadPackagingMaterialReceiptData(receiptId).AsEnumerable().Select(Function(r) CInt(r("PackagingMaterialId"))))
         Assert.StartsWith("Error opening packaging material record:", _host.Service.DeletePackagingMaterial(receiptId, CInt(lids.ID)))

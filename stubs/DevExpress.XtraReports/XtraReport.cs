@@ -643,7 +643,9 @@ namespace DevExpress.XtraReports.UI
         public void SaveLayout(string path) { LayoutXml.Save(this).Save(path); }
         public void SaveLayoutToXml(Stream stream) { SaveLayout(stream); }
         public void SaveLayoutToXml(string path) { SaveLayout(path); }
-        public void LoadLayout(Stream stream) { LayoutXml.Load(this, XDocument.Load(stream)); }
+        // A layout stream already read to its end is read again from its start: LabelGenerator loads one layout stream into each
+        // copy of a label or pallet card.
+        public void LoadLayout(Stream stream) { if (stream.CanSeek && stream.Position >= stream.Length) stream.Position = 0; LayoutXml.Load(this, XDocument.Load(stream)); }
         public void LoadLayout(string path) { LayoutXml.Load(this, XDocument.Load(path)); }
         public void LoadLayoutFromXml(Stream stream) { LoadLayout(stream); }
         public void LoadLayoutFromXml(Stream stream, bool loadState) { LoadLayout(stream); }
@@ -733,7 +735,9 @@ namespace DevExpress.XtraReports.UI
     public class ReportPrintTool : IDisposable
     {
         public ReportPrintTool(IReport report) : this(report, true) { }
-        public ReportPrintTool(IReport report, bool createDocument) { Report = report; if (createDocument) report.CreateDocument(); }
+        // A report whose document exists (pages created, or merged in from other reports) keeps it, as a created document is
+        // what a print tool shows and prints.
+        public ReportPrintTool(IReport report, bool createDocument) { Report = report; if (createDocument && report.PrintingSystem.Pages.Count == 0) report.CreateDocument(); }
         public IReport Report { get; }
         public PrintingSystemBase PrintingSystem { get { return Report.PrintingSystem; } }
         void Ensure() { if (PrintingSystem.Pages.Count == 0) Report.CreateDocument(); }

@@ -1073,12 +1073,18 @@ Partial Public Class MasterDataSet
         Public Sub New()
             MyBase.New
             Me.TableName = "Supplier"
+            Me.InitClass
         End Sub
         Friend Sub New(ByVal table As Global.System.Data.DataTable)
             MyBase.New
             Me.TableName = table.TableName
         End Sub
         Friend Sub InitVars()
+        End Sub
+        ' The addresses 010's SupplierExport writes after its fill (which adds the columns it selects).
+        Private Sub InitClass()
+            MyBase.Columns.Add(New Global.System.Data.DataColumn("PhysicalAddress", GetType(String), Nothing, Global.System.Data.MappingType.Element))
+            MyBase.Columns.Add(New Global.System.Data.DataColumn("PostalAddress", GetType(String), Nothing, Global.System.Data.MappingType.Element))
         End Sub
         Protected Overrides Function NewRowFromBuilder(ByVal builder As Global.System.Data.DataRowBuilder) As Global.System.Data.DataRow
             Return New SupplierRow(builder)

@@ -19,11 +19,11 @@ Public Class PalletDataFetch
         Dim dispatchId As Integer = filters
         Dim where As String = ""
         If dispatchId > 0 Then
-            where &= " AND DespatchPallet.DespatchID = @DespatchId"
+            where &= " WHERE DespatchPallet.DespatchID = @DespatchId"
         End If
         Dim palletAdapter As SqlDataAdapter
-        ' The inner join on SourcePalletId leaves out pallets with no source pallet. DISTINCT
-        ' collapses a pallet that the joins would repeat.
+        ' The left join on SourcePalletId keeps pallets with no source pallet (OriginalPalletNumber
+        ' NULL). DISTINCT collapses a pallet that the joins would repeat.
         palletAdapter = New SqlDataAdapter("SELECT DISTINCT Pallet.PalletNumber" &
                                            ", PalletType.PalletTypeCode" &
                                            ", Pallet_1.PalletNumber AS OriginalPalletNumber" &
@@ -34,7 +34,7 @@ Public Class PalletDataFetch
                                            " INNER JOIN DespatchPallet ON Pallet.PalletId = DespatchPallet.PalletId" &
                                            " INNER JOIN Despatch ON DespatchPallet.DespatchId = Despatch.DespatchID" &
                                            " INNER JOIN Facility ON Despatch.SourceFacilityId = Facility.FacilityId" &
-                                           " INNER JOIN Pallet AS Pallet_1 ON Pallet.SourcePalletId = Pallet_1.PalletId" & where, CType(tran.Connection, SqlConnection))
+                                           " LEFT JOIN Pallet AS Pallet_1 ON Pallet.SourcePalletId = Pallet_1.PalletId" & where, CType(tran.Connection, SqlConnection))
         If dispatchId > 0 Then
             palletAdapter.SelectCommand.Parameters.AddWithValue("@DespatchId", dispatchId)
         End If

@@ -92,6 +92,27 @@ Public Class GardeLinDataSyncExportTests
     End Sub
 
     <Fact>
+    Public Sub MasterDataExportSendsTheSuppliersWithTheirAddresses()
+        Using host As New StandIn()
+            Registry.AppReg(_sysArgs).GardeLinWebService = host.Url
+            Registry.AppReg(_sysArgs).PhysicalAddressTypeId = 1
+            Registry.AppReg(_sysArgs).PostalAddressTypeId = 2
+            _sysArgs.Db.ExecuteNonQuery(_sysArgs.Db.GetSqlStringCommand(
+                "INSERT INTO EntityAddress (EntityId, EntityAddressTypeId, StreetNumber, StreetRoad, Suburb, CityTown, PostalCode, Country) " &
+                "SELECT EntityId, 1, '5', 'Orchard Road', 'Te Puke', 'Tauranga', '3119', 'New Zealand' FROM Entity WHERE EntityCode = 'SUP1' UNION ALL " &
+                "SELECT EntityId, 2, '', 'PO Box 42', '', 'Te Puke', '3153', '' FROM Entity WHERE EntityCode = 'SUP1'"))
+
+            Assert.Null(ExportMasterData("Supplier"))
+
+            Dim kept = host.Kept("masterdata.xml", "Supplier").Single(Function(r) CStr(r("SupplierCode")) = "SUP1")
+            Dim lines = Function(c As String) CStr(kept(c)).Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+            Assert.Equal("Orchard Supplies Ltd", CStr(kept("SupplierDescription")))
+            Assert.Equal({"5 Orchard Road", "Te Puke", "Tauranga", "3119", "New Zealand"}, lines("PhysicalAddress"))
+            Assert.Equal({"PO Box 42", "Te Puke", "3153"}, lines("PostalAddress"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub MasterDataExportReportsAServiceThatDoesNotAnswer()
         Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         probe.Start() : Dim port = CType(probe.LocalEndpoint, Net.IPEndPoint).Port : probe.Stop()
@@ -119,6 +140,30 @@ Public Class GardeLinDataSyncExportTests
             Dim kept = host.Kept("datasync.xml", "Dispatch").Single()
             Assert.Equal({despatch.DespatchRef, "FRESHCO", "PH1", "FRT1", "FRESHCO-DC"},
                          {"DispatchNumber", "CustomerCode", "SiteCode", "CarrierCode", "DeliveryAddressCode"}.Select(Function(c) CStr(kept(c))).ToArray())
+            ' Its one pallet (made from no other, so no original pallet number), not the catalog's other despatch's.
+            Dim palletNumber = CStr(_sysArgs.Db.ExecuteScalar(_sysArgs.Db.GetSqlStringCommand(
+                "SELECT p.PalletNumber FROM Pallet p INNER JOIN DespatchPallet dp ON dp.PalletId = p.PalletId WHERE dp.DespatchId = " & despatchId)))
+            Dim pallet = host.Kept("datasync.xml", "Pallet").Single()
+            Assert.Equal(palletNumber, CStr(pallet("PalletNumber")))
+            Assert.True(pallet.IsNull("OriginalPalletNumber"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DispatchDataSyncRefusesADespatchThatDoesNotOpen()
+        Using host As New StandIn()
+            Registry.AppReg(_sysArgs).GardeLinWebService = host.Url
+            Dim result As IMethodResult
+            Using conn = _sysArgs.Db.CreateConnection()
+                conn.Open()
+                Dim tran = conn.BeginTransaction()
+                result = New DispatchDataSync().SyncData(_sysArgs, Integer.MaxValue, tran, False)
+                tran.Rollback()
+            End Using
+
+            Assert.Equal(IMethodResult.MethodResultStatus.DBError, result.Result)
+            Assert.StartsWith("Error opening despatch record", result.ErrorMessage)
+            Assert.False(IO.File.Exists(IO.Path.Combine(host.DataDir, "datasync.xml")))
         End Using
     End Sub
 

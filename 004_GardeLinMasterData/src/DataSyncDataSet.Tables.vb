@@ -52,6 +52,14 @@ Partial Public Class DataSyncDataSet
         MyBase.Tables.Add(Me.tableImportSettings)
     End Sub
     
+    ' What the data sync service receives: the sent tables read with their schema, then merged in with the columns
+    ' that this set's tables do not declare (else the rows of PalletLine and ProductionRun arrive without values).
+    Protected Overrides Sub ReadXmlSerializable(ByVal reader As Global.System.Xml.XmlReader)
+        Dim ds As Global.System.Data.DataSet = New Global.System.Data.DataSet
+        ds.ReadXml(reader)
+        Me.Merge(ds, False, Global.System.Data.MissingSchemaAction.Add)
+    End Sub
+    
     Partial Public Class ProductLineDataTable
         Inherits Global.System.Data.TypedTableBase(Of ProductLineRow)
         Public Sub New()

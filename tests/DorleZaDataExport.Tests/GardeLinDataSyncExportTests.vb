@@ -146,6 +146,10 @@ Public Class GardeLinDataSyncExportTests
             Dim pallet = host.Kept("datasync.xml", "Pallet").Single()
             Assert.Equal(palletNumber, CStr(pallet("PalletNumber")))
             Assert.True(pallet.IsNull("OriginalPalletNumber"))
+            ' Its line: the pallet's two packs of its product line.
+            Dim line = host.Kept("datasync.xml", "PalletLine").Single()
+            Assert.Equal(palletNumber, CStr(line("PalletNumber")))
+            Assert.Equal(2D, CDec(line("InstoreQuantity")))
         End Using
     End Sub
 

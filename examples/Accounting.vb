@@ -285,16 +285,18 @@ Public Module Accounting
 #Region " ALRATRA "
 
     ''' <summary>
-    ''' alratra-upload url user password archive-folder: the settings and records of UseAlratra; AlratraDataExport's
-    ''' UploadData for this week then writes the trays file to the archive folder and uploads it to the ALRATRA upload
-    ''' stand-in (stubs/AlratraUpload) at url. No packs are made here, so the file holds its header line only.
+    ''' alratra-upload url user password archive-folder: the settings and records of UseAlratra and AlratraPacks;
+    ''' AlratraDataExport's UploadData for this week then writes the trays file (a line of the three packs) to the archive
+    ''' folder and uploads it to the ALRATRA upload stand-in (stubs/AlratraUpload) at url.
     ''' </summary>
     Public Function AlratraUploadCommand(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
         If args.Length < 4 Then
             Console.Error.WriteLine("usage: alratra-upload url user password archive-folder")
             Return 2
         End If
-        UseAlratra(sysArgs, args(0), args(1), args(2), args(3), DateTime.Now.ToString("HHmmss"))
+        Dim stamp As String = DateTime.Now.ToString("HHmmss")
+        UseAlratra(sysArgs, args(0), args(1), args(2), args(3), stamp)
+        AlratraPacks(sysArgs, stamp)
 
         Dim export As New AlratraDataExport(sysArgs)
         AddHandler export.ReportProgress, Sub(p, m) Console.Write(m)
@@ -334,6 +336,28 @@ Public Module Accounting
             .AlratraExportPackerId = CInt(packer.ID)
             .AlratraSeasonId = CInt(season.ID)
         End With
+    End Sub
+
+    ''' <summary>
+    ''' Three packs packed today in UseAlratra's packhouse PH{stamp}: product K{stamp} (kiwifruit V{stamp}, size 33, grade
+    ''' G{stamp} of ALRATRA code C1) from grower GR{stamp}'s planting of growing method M{stamp}.
+    ''' </summary>
+    Public Sub AlratraPacks(ByVal sysArgs As ISystemArguments, ByVal stamp As String)
+        Dim produce = PackingLine.Insert(sysArgs, "Produce", "ProduceCode", "P" & stamp, "ProduceDescription", "Kiwifruit")
+        Dim variety = PackingLine.Insert(sysArgs, "Variety", "ProduceId", produce, "VarietyCode", "V" & stamp, "VarietyDescription", "Hayward")
+        Dim grade = PackingLine.Insert(sysArgs, "Grade", "GradeCode", "G" & stamp, "GradeDescription", "Class 1", "ALRATRACode", "C1")
+        Dim size = PackingLine.Insert(sysArgs, "ProductSize", "ProduceId", produce, "ProductSizeCode", "33", "ProductSizeDescription", "Count 33")
+        Dim product = PackingLine.Insert(sysArgs, "Product", "ProduceId", produce, "VarietyId", variety, "GradeId", grade, "ProductSizeId", size,
+            "ProductCode", "K" & stamp, "ProductDescription", "Hayward count 33", "InwardsProduct", 0)
+        Dim method = PackingLine.Insert(sysArgs, "GrowingMethod", "Code", "M" & stamp, "Description", "Conventional")
+        Dim grower = PackingLine.Insert(sysArgs, "Supplier", "SupplierCode", "GR" & stamp, "SupplierDescription", "Kiwi Grower")
+        Dim orchard = PackingLine.Insert(sysArgs, "SupplierModule", "SupplierId", grower, "SupplierModuleCode", "O" & stamp)
+        Dim planting = PackingLine.Insert(sysArgs, "Planting", "SupplierModuleId", orchard, "ProduceId", produce, "VarietyId", variety,
+            "PlantingCode", "PL" & stamp, "GrowingMethodId", method)
+        Dim facility = CInt(sysArgs.Db.ExecuteScalar(sysArgs.Db.GetSqlStringCommand($"SELECT FacilityId FROM Facility WHERE FacilityCode = 'PH{stamp}'")))
+        For i As Integer = 1 To 3
+            PackingLine.Insert(sysArgs, "Pack", "PackedOnDate", Today.ToString("yyyyMMdd"), "ProductID", product, "PlantingID", planting, "FacilityId", facility, "Weight", 10D)
+        Next
     End Sub
 
 #End Region

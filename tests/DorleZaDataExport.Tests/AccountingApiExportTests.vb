@@ -114,6 +114,7 @@ Public Class AccountingApiExportTests
         Using alratra As New AlratraUploadStandIn.Server("http://127.0.0.1:0", "packhouse", "pw")
             Dim archive = IO.Path.Combine(IO.Path.GetTempPath(), "alratra-" & Guid.NewGuid().ToString("N"))
             DorleZaExamples.Accounting.UseAlratra(_sysArgs, alratra.Url, "packhouse", "pw", archive, "400001")
+            DorleZaExamples.Accounting.AlratraPacks(_sysArgs, "400001")
 
             Dim result = New DorleZa.DataExport.AlratraDataExport(_sysArgs).UploadData(Today.AddDays(-7), Today)
 
@@ -122,7 +123,12 @@ Public Class AccountingApiExportTests
             Assert.Matches("^AICPKR_A\d\dPK400001_\d{8}_\d{6}\.csv$", sent.Key)
             Dim archived = IO.Directory.GetFiles(archive).Single()
             Assert.Equal(IO.File.ReadAllText(archived), AlratraUploadStandIn.Server.Text(sent.Value))
-            Assert.StartsWith("season,packercode,grower,variety,growmethod,packdate,size,class,trays", AlratraUploadStandIn.Server.Text(sent.Value))
+            Dim season As New Season(_sysArgs)
+            Assert.Equal(IMethodResult.MethodResultStatus.Success, season.OpenRecord(Registry.AppReg(_sysArgs).AlratraSeasonId).Result)
+            ' The header, then the three packs' trays of the day, grower, product and growing method.
+            Assert.Equal({"season,packercode,grower,variety,growmethod,packdate,size,class,trays",
+                          $"{season.AlratraSeason},PK400001,GR400001,V400001,M400001,{Today:dd/MM/yyyy},33,C1,3"},
+                         AlratraUploadStandIn.Server.Text(sent.Value).Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries))
         End Using
     End Sub
 

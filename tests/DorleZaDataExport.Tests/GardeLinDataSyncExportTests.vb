@@ -128,13 +128,28 @@ Public Class GardeLinDataSyncExportTests
             Dim despatchId = DorleZaExamples.WebApi.ExampleDespatch(_sysArgs, _catalog.ExampleData, "PH1")
             Dim despatch As New Despatch(_sysArgs)
             despatch.OpenRecord(despatchId).ThrowIfError()
+            ' The packs' packrun of their planting and a batch of it, which the production run and product line fetches join.
+            Dim packrunId = Scalar("SELECT MIN(pj.PackrunID) FROM PackJob pj INNER JOIN Pack p ON p.PackJobID = pj.PackJobID " &
+                                   "INNER JOIN DespatchPack dp ON dp.PackId = p.PackID WHERE dp.DespatchId = " & despatchId)
+            Dim plantingId = Scalar("SELECT MIN(p.PlantingID) FROM Pack p INNER JOIN DespatchPack dp ON dp.PackId = p.PackID WHERE dp.DespatchId = " & despatchId)
+            Dim batchId = Scalar($"INSERT INTO Batch (BatchCode, PlantingId) VALUES ('B{packrunId}', {plantingId}); SELECT CAST(SCOPE_IDENTITY() AS INT)")
+            Scalar($"UPDATE Packrun SET PlantingId = {plantingId}, BatchId = {batchId} WHERE PackrunId = {packrunId}")
+            Scalar($"UPDATE Pack SET BatchId = {batchId} WHERE PackID IN (SELECT PackId FROM DespatchPack WHERE DespatchId = {despatchId})")
             Dim result As IMethodResult
-            Using conn = _sysArgs.Db.CreateConnection()
-                conn.Open()
-                Dim tran = conn.BeginTransaction()
-                result = New DispatchDataSync().SyncData(_sysArgs, despatchId, tran, False)
-                tran.Commit()
-            End Using
+            ' In the culture of a user whose translation is en-NZ (TranslationUtil sets the thread's): the product line
+            ' fetch gives its dates as dd/mm/yyyy text for the set's date columns.
+            Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-NZ")
+            Try
+                Using conn = _sysArgs.Db.CreateConnection()
+                    conn.Open()
+                    Dim tran = conn.BeginTransaction()
+                    result = New DispatchDataSync().SyncData(_sysArgs, despatchId, tran, False)
+                    tran.Commit()
+                End Using
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = culture
+            End Try
 
             Assert.True(result.Result = IMethodResult.MethodResultStatus.Successful, result.ErrorMessage)
             Dim kept = host.Kept("datasync.xml", "Dispatch").Single()
@@ -146,12 +161,25 @@ Public Class GardeLinDataSyncExportTests
             Dim pallet = host.Kept("datasync.xml", "Pallet").Single()
             Assert.Equal(palletNumber, CStr(pallet("PalletNumber")))
             Assert.True(pallet.IsNull("OriginalPalletNumber"))
-            ' Its line: the pallet's two packs of its product line.
+            ' Its line: the pallet's two packs of its product line, the packrun's product line of SUP1's APL-80 packed at PH1.
             Dim line = host.Kept("datasync.xml", "PalletLine").Single()
             Assert.Equal(palletNumber, CStr(line("PalletNumber")))
             Assert.Equal(2D, CDec(line("InstoreQuantity")))
+            Dim packrunCode = CStr(_sysArgs.Db.ExecuteScalar(_sysArgs.Db.GetSqlStringCommand("SELECT PackrunCode FROM Packrun WHERE PackrunId = " & packrunId)))
+            Dim productLine = host.Kept("datasync.xml", "ProductLine").Single()
+            Assert.Equal({CStr(line("ProductLineCode")), packrunCode, "APL-80", "SUP1", "SUP1", "PH1"},
+                         {"ProductLineCode", "ProductionRunCode", "ProductCode", "SupplierCode", "GrowerCode", "SiteCode"}.Select(Function(c) CStr(productLine(c))).ToArray())
+            Assert.StartsWith($"{batchId}_{packrunId}_", CStr(productLine("ProductLineCode")))
+            Dim run = host.Kept("datasync.xml", "ProductionRun").Single()
+            Assert.Equal({packrunCode, "SUP1"}, {CStr(run("ProductionRunCode")), CStr(run("GrowerCode"))})
         End Using
     End Sub
+
+    ''' <summary>Runs a statement of test data; its first value as an Integer (0 when it gives none).</summary>
+    Private Function Scalar(ByVal sql As String) As Integer
+        Dim value = _sysArgs.Db.ExecuteScalar(_sysArgs.Db.GetSqlStringCommand(sql))
+        Return If(value Is Nothing OrElse IsDBNull(value), 0, CInt(value))
+    End Function
 
     <Fact>
     Public Sub DispatchDataSyncRefusesADespatchThatDoesNotOpen()

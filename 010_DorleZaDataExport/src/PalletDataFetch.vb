@@ -29,6 +29,7 @@ Public Class PalletDataFetch
                                            ", Pallet_1.PalletNumber AS OriginalPalletNumber" &
                                            ", Pallet.PalletId" &
                                            ", Pallet.AlternatePalletNumber" &
+                                           ", Facility.FacilityCode" &
                                            " FROM Pallet" &
                                            " INNER JOIN PalletType ON Pallet.PalletTypeId = PalletType.PalletTypeID" &
                                            " INNER JOIN DespatchPallet ON Pallet.PalletId = DespatchPallet.PalletId" &

@@ -161,6 +161,7 @@ Public Class GardeLinDataSyncExportTests
             Dim pallet = host.Kept("datasync.xml", "Pallet").Single()
             Assert.Equal(palletNumber, CStr(pallet("PalletNumber")))
             Assert.True(pallet.IsNull("OriginalPalletNumber"))
+            Assert.Equal("PH1", CStr(pallet("SourceSiteCode")))
             ' Its line: the pallet's two packs of its product line, the packrun's product line of SUP1's APL-80 packed at PH1.
             Dim line = host.Kept("datasync.xml", "PalletLine").Single()
             Assert.Equal(palletNumber, CStr(line("PalletNumber")))

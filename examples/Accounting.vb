@@ -56,6 +56,8 @@ Public Module Accounting
             .ProductionCompanyName = company
             .BcSalesInvoiceGlCode = "41000"
             .BcSalesInvoiceGlDescription = "Fruit sales"
+            .BcSalesCreditGlCode = "41100"
+            .BcSalesCreditGlDescription = "Fruit credits"
         End With
     End Sub
 
@@ -278,6 +280,21 @@ Public Module Accounting
                 .Quantity = l.Qty, .UnitPrice = l.Price}.SaveRecord())
         Next
         Return CInt(inv.ID)
+    End Function
+
+    ''' <summary>
+    ''' A credit note C{stamp} of today (a price negotiation, exchange rate 1) on the order of sales invoice invoiceId
+    ''' (MakeSalesInvoice): 2 of the order's first line (the trays) credited at 12.50. Returns the credit note's id.
+    ''' </summary>
+    Public Function MakeSalesCredit(ByVal sysArgs As ISystemArguments, ByVal invoiceId As Integer, ByVal stamp As String) As Integer
+        Dim inv As New SalesInvoice(sysArgs)
+        Check(inv.OpenRecord(invoiceId))
+        Dim orderId = inv.Despatch.OrderId
+        Dim lineId = CInt(sysArgs.Db.ExecuteScalar(sysArgs.Db.GetSqlStringCommand($"SELECT MIN(OrderLineID) FROM OrderLine WHERE OrderID = {orderId}")))
+        Dim creditId = PackingLine.Insert(sysArgs, "CreditNote", "CreditRef", "C" & stamp, "CreditDate", Today.ToString("yyyyMMdd"), "OrderId", orderId,
+            "CreditTypeID", CInt(CreditType.CreditTypeIndex.PriceNegotiation), "CreditExchangeRate", 1D)
+        PackingLine.Insert(sysArgs, "CreditNoteLine", "CreditNoteId", creditId, "OrderLineId", lineId, "Quantity", 2, "Rate", 12.5D)
+        Return creditId
     End Function
 
 #End Region

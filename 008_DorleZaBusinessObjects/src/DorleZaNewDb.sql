@@ -6152,3 +6152,34 @@ FROM [dbo].[Pack] pk
 WHERE plt.[IsBinPalletType] = 1 AND pa.[TippedPackrunId] > 0
 GROUP BY pk.[BatchId];
 GO
+-- issue 24, BusinessCentralExport's sales credits (010 BcSalesCredit): a credit note's header rows (one per credit note
+-- line, filtered on UnitPrice) with its order's customer, trader and date, and the lines it sends (each credited order
+-- line's product at the credit's rate). The return facility is the credit note's; the currency the credit's. No table
+-- ties a credit note line to a sub-variety, so SubVarietyCode is NULL (as vw_BcInvoiceLineDimension's).
+CREATE VIEW [dbo].[vw_InvoiceLinesCredits] AS
+SELECT cn.[CreditNoteID] AS [Id], cn.[CreditRef] AS [InvoiceNumber], c.[CustomerCode] AS [Code], cn.[CreditDate] AS [InvoiceDate],
+  t.[TraderCode], cur.[CurrencyCode], f.[FacilityCode] AS [ReturnFacilityCode], e.[EntityCode] AS [CustomerEntityCode],
+  o.[OrderDate], cnl.[Rate] AS [UnitPrice]
+FROM [dbo].[CreditNoteLine] cnl
+  INNER JOIN [dbo].[CreditNote] cn ON cn.[CreditNoteID] = cnl.[CreditNoteId]
+  INNER JOIN [dbo].[Order] o ON o.[OrderID] = cn.[OrderId]
+  INNER JOIN [dbo].[Customer] c ON c.[CustomerID] = o.[CustomerID]
+  LEFT JOIN [dbo].[Trader] t ON t.[TraderId] = o.[TraderId]
+  LEFT JOIN [dbo].[Currency] cur ON cur.[CurrencyId] = cn.[CreditCurrencyId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = cn.[FacilityId]
+  LEFT JOIN [dbo].[Entity] e ON e.[EntityId] = c.[EntityID]
+WHERE cnl.[DeletedDate] = '20991231' AND cn.[DeletedDate] = '20991231';
+GO
+CREATE VIEW [dbo].[vw_BcCreditLineDimension] AS
+SELECT cnl.[CreditNoteId] AS [CreditNoteID], ol.[LineNumber], CAST(NULL AS NVARCHAR(20)) AS [SubVarietyCode],
+  ab.[AccountingBranchCode], sm.[SupplierModuleCode], p.[ProductCode], p.[ProductDescription], cnl.[Quantity],
+  cnl.[Rate] AS [PricePerUnit], u.[UnitOfMeasureCode]
+FROM [dbo].[CreditNoteLine] cnl
+  INNER JOIN [dbo].[OrderLine] ol ON ol.[OrderLineID] = cnl.[OrderLineId]
+  INNER JOIN [dbo].[Order] o ON o.[OrderID] = ol.[OrderID]
+  INNER JOIN [dbo].[Product] p ON p.[ProductId] = ol.[ProductID]
+  LEFT JOIN [dbo].[AccountingBranch] ab ON ab.[AccountingBranchId] = p.[AccountingBranchId]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = o.[SupplierModuleId]
+  LEFT JOIN [dbo].[UnitOfMeasure] u ON u.[UnitOfMeasureId] = p.[DefaultUnitOfMeasureId]
+WHERE cnl.[DeletedDate] = '20991231';
+GO

@@ -94,6 +94,34 @@ Public Class AccountingApiExportTests
     End Sub
 
     <Fact>
+    Public Sub BusinessCentralExportPostsASalesCreditAsACreditMemoAndMarksItExported()
+        Using ledger As New BusinessCentralStandIn.Server("http://127.0.0.1:0", "dorleza", "s3cret")
+            DorleZaExamples.Accounting.UseBusinessCentral(_sysArgs, ledger.Url, "dorleza", "s3cret", "Produce Co")
+            Dim creditId = DorleZaExamples.Accounting.MakeSalesCredit(_sysArgs, DorleZaExamples.Accounting.MakeSalesInvoice(_sysArgs, "200003"), "200003")
+            ' The accounting export's row of a credit note: its id, of type 2.
+            Dim rows As New DataTable()
+            rows.Columns.Add("Id", GetType(Integer))
+            rows.Columns.Add("TypeId", GetType(Integer))
+            rows.Rows.Add(creditId, 2)
+
+            Dim result = New DorleZa.DataExport.BusinessCentralExport(_sysArgs).Export(rows)
+
+            Assert.True(result.Result = IMethodResult.MethodResultStatus.Successful, result.ErrorMessage)
+            Dim sent = ledger.Records("Produce Co", "integrationTransactions").Single()
+            Assert.Equal("Sales Document", CStr(sent("type")))
+            Dim doc = Newtonsoft.Json.Linq.JObject.Parse(CStr(sent("payload")))
+            Assert.Equal({"Credit Memo", "C200003", "FC200003", Today.ToString("yyyy-MM-dd")},
+                         {"documentType", "documentNumber", "sellToCustomerNumber", "postingDate"}.Select(Function(k) CStr(doc(k))).ToArray())
+            Dim line = doc("salesLines").Single()
+            Assert.Equal({"10000", "41100", "TRAY200003 - Apples tray"}, {"lineNumber", "number", "description"}.Select(Function(k) CStr(line(k))).ToArray())
+            Assert.Equal({12.5D, 2D}, {CDec(line("unitPrice")), CDec(line("quantity"))})
+            Dim credit As New CreditNote(_sysArgs)
+            Assert.Equal(IMethodResult.MethodResultStatus.Success, credit.OpenRecord(creditId).Result)
+            Assert.True(credit.Exported)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub BusinessCentralExportFailsAndMarksNothingWhenTheTokenIsRefused()
         Using ledger As New BusinessCentralStandIn.Server("http://127.0.0.1:0", "dorleza", "s3cret")
             DorleZaExamples.Accounting.UseBusinessCentral(_sysArgs, ledger.Url, "dorleza", "wrong", "Produce Co")

@@ -58,6 +58,8 @@ Public Module Accounting
             .BcSalesInvoiceGlDescription = "Fruit sales"
             .BcSalesCreditGlCode = "41100"
             .BcSalesCreditGlDescription = "Fruit credits"
+            .BCGrowerPaymentGlCode = "50000"
+            .BCGrowerPaymentGlDescription = "Grower payments"
         End With
     End Sub
 
@@ -295,6 +297,22 @@ Public Module Accounting
             "CreditTypeID", CInt(CreditType.CreditTypeIndex.PriceNegotiation), "CreditExchangeRate", 1D)
         PackingLine.Insert(sysArgs, "CreditNoteLine", "CreditNoteId", creditId, "OrderLineId", lineId, "Quantity", 2, "Rate", 12.5D)
         Return creditId
+    End Function
+
+    ''' <summary>
+    ''' Grower GR{stamp}'s payment invoice P{stamp} of today (orchard O{stamp}, no GL code of its own): 100 units of
+    ''' product GP{stamp} (grade Export, size Count 36) at 2.50. Returns the payment invoice's id.
+    ''' </summary>
+    Public Function MakeGrowerInvoice(ByVal sysArgs As ISystemArguments, ByVal stamp As String) As Integer
+        Dim grade = PackingLine.Insert(sysArgs, "Grade", "GradeCode", "GE" & stamp, "GradeDescription", "Export")
+        Dim size = PackingLine.Insert(sysArgs, "ProductSize", "ProductSizeCode", "36", "ProductSizeDescription", "Count 36")
+        Dim product = PackingLine.Insert(sysArgs, "Product", "ProductCode", "GP" & stamp, "ProductDescription", "Apples export 36", "GradeId", grade, "ProductSizeId", size)
+        Dim grower = PackingLine.Insert(sysArgs, "Supplier", "SupplierCode", "GR" & stamp, "SupplierDescription", "Hillside Growers")
+        Dim orchard = PackingLine.Insert(sysArgs, "SupplierModule", "SupplierId", grower, "SupplierModuleCode", "O" & stamp)
+        Dim invoice = PackingLine.Insert(sysArgs, "PaymentInvoice", "SupplierId", grower, "SupplierModuleId", orchard, "InvoiceNumber", "P" & stamp,
+            "InvoiceDate", Today.ToString("yyyyMMdd"))
+        PackingLine.Insert(sysArgs, "PaymentInvoiceLine", "PaymentInvoiceId", invoice, "ProductId", product, "Quantity", 100D, "Rate", 2.5D, "Total", 250D)
+        Return invoice
     End Function
 
 #End Region

@@ -6183,3 +6183,28 @@ FROM [dbo].[CreditNoteLine] cnl
   LEFT JOIN [dbo].[UnitOfMeasure] u ON u.[UnitOfMeasureId] = p.[DefaultUnitOfMeasureId]
 WHERE cnl.[DeletedDate] = '20991231';
 GO
+-- issue 24, BusinessCentralExport's grower payment invoices (010 BcGrowerInvoiceDataFetch.FetchGrowerInvoices, for
+-- BcGrowerInvoice): a payment invoice's lines with its grower (the invoice's supplier, with the supplier's GL code and
+-- description), the line product's grade, size and unit of measure, the sub-variety of the line's planting, the
+-- invoice's supplier module, and its packrun's facility with that facility's accounting branch (as
+-- FetchGrowerInvoiceCosts takes them).
+CREATE VIEW [dbo].[vw_BcGrowerInvoices] AS
+SELECT pi.[PaymentInvoiceId], pi.[InvoiceNumber], s.[SupplierCode], s.[SupplierDescription], pi.[InvoiceDate], pi.[CreatedDateTime],
+  f.[FacilityCode], pil.[Rate], pil.[Quantity], sv.[SubVarietyCode], sv.[SubVarietyDescription], ab.[AccountingBranchCode],
+  sm.[SupplierModuleCode], g.[GradeDescription], ps.[ProductSizeDescription], u.[UnitOfMeasureCode] AS [UOM], s.[GLCode],
+  s.[GLDescription]
+FROM [dbo].[PaymentInvoiceLine] pil
+  INNER JOIN [dbo].[PaymentInvoice] pi ON pi.[PaymentInvoiceId] = pil.[PaymentInvoiceId]
+  INNER JOIN [dbo].[Supplier] s ON s.[SupplierId] = pi.[SupplierId]
+  LEFT JOIN [dbo].[Product] p ON p.[ProductId] = pil.[ProductId]
+  LEFT JOIN [dbo].[Grade] g ON g.[GradeId] = p.[GradeId]
+  LEFT JOIN [dbo].[ProductSize] ps ON ps.[ProductSizeId] = p.[ProductSizeId]
+  LEFT JOIN [dbo].[UnitOfMeasure] u ON u.[UnitOfMeasureId] = p.[DefaultUnitOfMeasureId]
+  LEFT JOIN [dbo].[Planting] pl ON pl.[PlantingId] = pil.[PlantingId]
+  LEFT JOIN [dbo].[SubVariety] sv ON sv.[SubVarietyId] = pl.[SubVarietyId]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = pi.[SupplierModuleId]
+  LEFT JOIN [dbo].[Packrun] pr ON pr.[PackrunId] = pi.[PackrunId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = pr.[FacilityId]
+  LEFT JOIN [dbo].[AccountingBranch] ab ON ab.[AccountingBranchId] = f.[AccountingBranchId]
+WHERE pil.[DeletedDate] = '20991231' AND pi.[DeletedDate] = '20991231';
+GO

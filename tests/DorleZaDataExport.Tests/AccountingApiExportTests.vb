@@ -122,6 +122,36 @@ Public Class AccountingApiExportTests
     End Sub
 
     <Fact>
+    Public Sub BusinessCentralExportPostsAGrowerPaymentInvoiceAsAPurchaseInvoiceAndMarksItExported()
+        Using ledger As New BusinessCentralStandIn.Server("http://127.0.0.1:0", "dorleza", "s3cret")
+            DorleZaExamples.Accounting.UseBusinessCentral(_sysArgs, ledger.Url, "dorleza", "s3cret", "Produce Co")
+            Dim invoiceId = DorleZaExamples.Accounting.MakeGrowerInvoice(_sysArgs, "200004")
+            ' The accounting export's row of a grower payment invoice: its id, of type 5.
+            Dim rows As New DataTable()
+            rows.Columns.Add("Id", GetType(Integer))
+            rows.Columns.Add("TypeId", GetType(Integer))
+            rows.Rows.Add(invoiceId, 5)
+
+            Dim result = New DorleZa.DataExport.BusinessCentralExport(_sysArgs).Export(rows)
+
+            Assert.True(result.Result = IMethodResult.MethodResultStatus.Successful, result.ErrorMessage)
+            Dim sent = ledger.Records("Produce Co", "integrationTransactions").Single()
+            Assert.Equal("Purchase Document", CStr(sent("type")))
+            Dim doc = Newtonsoft.Json.Linq.JObject.Parse(CStr(sent("payload")))
+            Assert.Equal({"Invoice", "GPP200004", "GR200004", Today.ToString("yyyy-MM-dd")},
+                         {"documentType", "documentNumber", "buyFromVendorNumber", "documentDate"}.Select(Function(k) CStr(doc(k))).ToArray())
+            ' The grower has no GL code, so the line takes the grower payment GL code.
+            Dim line = doc("purchaseLines").Single()
+            Assert.Equal({"10000", "50000", " - Export - Count 36", "Unit"},
+                         {"lineNumber", "number", "description", "unitOfMeasureCode"}.Select(Function(k) CStr(line(k))).ToArray())
+            Assert.Equal({2.5D, 100D}, {CDec(line("directUnitCost")), CDec(line("quantity"))})
+            Dim invoice As New PaymentInvoice(_sysArgs)
+            Assert.Equal(IMethodResult.MethodResultStatus.Success, invoice.OpenRecord(invoiceId).Result)
+            Assert.True(invoice.Exported)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub BusinessCentralExportFailsAndMarksNothingWhenTheTokenIsRefused()
         Using ledger As New BusinessCentralStandIn.Server("http://127.0.0.1:0", "dorleza", "s3cret")
             DorleZaExamples.Accounting.UseBusinessCentral(_sysArgs, ledger.Url, "dorleza", "wrong", "Produce Co")

@@ -64,8 +64,9 @@ Public Module Accounting
     End Sub
 
     ''' <summary>
-    ''' bc-export url client-id secret company: one sales invoice (as myob-advance-export makes it) exported through
-    ''' BusinessCentralExport to the stand-in; the invoice is then marked exported and its despatch sent to accounts.
+    ''' bc-export url client-id secret company: one sales invoice (as myob-advance-export makes it), a credit note on its
+    ''' order (MakeSalesCredit) and a grower's payment invoice (MakeGrowerInvoice) exported through BusinessCentralExport to
+    ''' the stand-in; each is then marked exported, the sales invoice's despatch sent to accounts.
     ''' </summary>
     Public Function BusinessCentralExportCommand(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
         If args.Length < 4 Then
@@ -74,9 +75,20 @@ Public Module Accounting
         End If
         UseBusinessCentral(sysArgs, args(0), args(1), args(2), args(3))
 
-        Dim invoiceId As Integer = MakeSalesInvoice(sysArgs, DateTime.Now.ToString("HHmmss"))
+        Dim stamp As String = DateTime.Now.ToString("HHmmss")
+        Dim invoiceId As Integer = MakeSalesInvoice(sysArgs, stamp)
         Dim rows As DataTable = SalesInvoiceLinesToExport(sysArgs, invoiceId)
         Console.WriteLine("exporting invoice {0}: {1} line(s)", rows.Rows(0)("InvoiceNumber"), rows.Rows.Count)
+        ' The export's rows of the credit note (type 2) and the grower's payment invoice (type 5): their ids.
+        Dim creditId As Integer = MakeSalesCredit(sysArgs, invoiceId, stamp)
+        Dim growerInvoiceId As Integer = MakeGrowerInvoice(sysArgs, stamp)
+        For Each typeAndId In {({2, creditId}), ({5, growerInvoiceId})}
+            Dim row As DataRow = rows.NewRow()
+            row("TypeId") = typeAndId(0)
+            row("Id") = typeAndId(1)
+            rows.Rows.Add(row)
+        Next
+        Console.WriteLine("and credit note C{0} ({1}), grower payment invoice P{0} ({2})", stamp, creditId, growerInvoiceId)
 
         Dim result As IMethodResult = New BusinessCentralExport(sysArgs).Export(rows)
         If result.Result <> IMethodResult.MethodResultStatus.Successful Then
@@ -87,6 +99,11 @@ Public Module Accounting
         Check(inv.OpenRecord(invoiceId))
         Console.WriteLine("exported to {0}: sales invoice {1} Exported={2} at {3}, despatch SentToAccounts={4}", args(0), invoiceId,
                           inv.Exported, inv.ExportedDateTime, inv.Despatch.SentToAccounts)
+        Dim credit As New CreditNote(sysArgs)
+        Check(credit.OpenRecord(creditId))
+        Dim growerInvoice As New PaymentInvoice(sysArgs)
+        Check(growerInvoice.OpenRecord(growerInvoiceId))
+        Console.WriteLine("credit note {0} Exported={1}, grower payment invoice {2} Exported={3}", creditId, credit.Exported, growerInvoiceId, growerInvoice.Exported)
         Return 0
     End Function
 

@@ -56,12 +56,17 @@ Public Module Accounting
             .ProductionCompanyName = company
             .BcSalesInvoiceGlCode = "41000"
             .BcSalesInvoiceGlDescription = "Fruit sales"
+            .BcSalesCreditGlCode = "41100"
+            .BcSalesCreditGlDescription = "Fruit credits"
+            .BCGrowerPaymentGlCode = "50000"
+            .BCGrowerPaymentGlDescription = "Grower payments"
         End With
     End Sub
 
     ''' <summary>
-    ''' bc-export url client-id secret company: one sales invoice (as myob-advance-export makes it) exported through
-    ''' BusinessCentralExport to the stand-in; the invoice is then marked exported and its despatch sent to accounts.
+    ''' bc-export url client-id secret company: one sales invoice (as myob-advance-export makes it), a credit note on its
+    ''' order (MakeSalesCredit) and a grower's payment invoice (MakeGrowerInvoice) exported through BusinessCentralExport to
+    ''' the stand-in; each is then marked exported, the sales invoice's despatch sent to accounts.
     ''' </summary>
     Public Function BusinessCentralExportCommand(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
         If args.Length < 4 Then
@@ -70,9 +75,20 @@ Public Module Accounting
         End If
         UseBusinessCentral(sysArgs, args(0), args(1), args(2), args(3))
 
-        Dim invoiceId As Integer = MakeSalesInvoice(sysArgs, DateTime.Now.ToString("HHmmss"))
+        Dim stamp As String = DateTime.Now.ToString("HHmmss")
+        Dim invoiceId As Integer = MakeSalesInvoice(sysArgs, stamp)
         Dim rows As DataTable = SalesInvoiceLinesToExport(sysArgs, invoiceId)
         Console.WriteLine("exporting invoice {0}: {1} line(s)", rows.Rows(0)("InvoiceNumber"), rows.Rows.Count)
+        ' The export's rows of the credit note (type 2) and the grower's payment invoice (type 5): their ids.
+        Dim creditId As Integer = MakeSalesCredit(sysArgs, invoiceId, stamp)
+        Dim growerInvoiceId As Integer = MakeGrowerInvoice(sysArgs, stamp)
+        For Each typeAndId In {({2, creditId}), ({5, growerInvoiceId})}
+            Dim row As DataRow = rows.NewRow()
+            row("TypeId") = typeAndId(0)
+            row("Id") = typeAndId(1)
+            rows.Rows.Add(row)
+        Next
+        Console.WriteLine("and credit note C{0} ({1}), grower payment invoice P{0} ({2})", stamp, creditId, growerInvoiceId)
 
         Dim result As IMethodResult = New BusinessCentralExport(sysArgs).Export(rows)
         If result.Result <> IMethodResult.MethodResultStatus.Successful Then
@@ -83,6 +99,11 @@ Public Module Accounting
         Check(inv.OpenRecord(invoiceId))
         Console.WriteLine("exported to {0}: sales invoice {1} Exported={2} at {3}, despatch SentToAccounts={4}", args(0), invoiceId,
                           inv.Exported, inv.ExportedDateTime, inv.Despatch.SentToAccounts)
+        Dim credit As New CreditNote(sysArgs)
+        Check(credit.OpenRecord(creditId))
+        Dim growerInvoice As New PaymentInvoice(sysArgs)
+        Check(growerInvoice.OpenRecord(growerInvoiceId))
+        Console.WriteLine("credit note {0} Exported={1}, grower payment invoice {2} Exported={3}", creditId, credit.Exported, growerInvoiceId, growerInvoice.Exported)
         Return 0
     End Function
 
@@ -280,21 +301,54 @@ Public Module Accounting
         Return CInt(inv.ID)
     End Function
 
+    ''' <summary>
+    ''' A credit note C{stamp} of today (a price negotiation, exchange rate 1) on the order of sales invoice invoiceId
+    ''' (MakeSalesInvoice): 2 of the order's first line (the trays) credited at 12.50. Returns the credit note's id.
+    ''' </summary>
+    Public Function MakeSalesCredit(ByVal sysArgs As ISystemArguments, ByVal invoiceId As Integer, ByVal stamp As String) As Integer
+        Dim inv As New SalesInvoice(sysArgs)
+        Check(inv.OpenRecord(invoiceId))
+        Dim orderId = inv.Despatch.OrderId
+        Dim lineId = CInt(sysArgs.Db.ExecuteScalar(sysArgs.Db.GetSqlStringCommand($"SELECT MIN(OrderLineID) FROM OrderLine WHERE OrderID = {orderId}")))
+        Dim creditId = PackingLine.Insert(sysArgs, "CreditNote", "CreditRef", "C" & stamp, "CreditDate", Today.ToString("yyyyMMdd"), "OrderId", orderId,
+            "CreditTypeID", CInt(CreditType.CreditTypeIndex.PriceNegotiation), "CreditExchangeRate", 1D)
+        PackingLine.Insert(sysArgs, "CreditNoteLine", "CreditNoteId", creditId, "OrderLineId", lineId, "Quantity", 2, "Rate", 12.5D)
+        Return creditId
+    End Function
+
+    ''' <summary>
+    ''' Grower GR{stamp}'s payment invoice P{stamp} of today (orchard O{stamp}, no GL code of its own): 100 units of
+    ''' product GP{stamp} (grade Export, size Count 36) at 2.50. Returns the payment invoice's id.
+    ''' </summary>
+    Public Function MakeGrowerInvoice(ByVal sysArgs As ISystemArguments, ByVal stamp As String) As Integer
+        Dim grade = PackingLine.Insert(sysArgs, "Grade", "GradeCode", "GE" & stamp, "GradeDescription", "Export")
+        Dim size = PackingLine.Insert(sysArgs, "ProductSize", "ProductSizeCode", "36", "ProductSizeDescription", "Count 36")
+        Dim product = PackingLine.Insert(sysArgs, "Product", "ProductCode", "GP" & stamp, "ProductDescription", "Apples export 36", "GradeId", grade, "ProductSizeId", size)
+        Dim grower = PackingLine.Insert(sysArgs, "Supplier", "SupplierCode", "GR" & stamp, "SupplierDescription", "Hillside Growers")
+        Dim orchard = PackingLine.Insert(sysArgs, "SupplierModule", "SupplierId", grower, "SupplierModuleCode", "O" & stamp)
+        Dim invoice = PackingLine.Insert(sysArgs, "PaymentInvoice", "SupplierId", grower, "SupplierModuleId", orchard, "InvoiceNumber", "P" & stamp,
+            "InvoiceDate", Today.ToString("yyyyMMdd"))
+        PackingLine.Insert(sysArgs, "PaymentInvoiceLine", "PaymentInvoiceId", invoice, "ProductId", product, "Quantity", 100D, "Rate", 2.5D, "Total", 250D)
+        Return invoice
+    End Function
+
 #End Region
 
 #Region " ALRATRA "
 
     ''' <summary>
-    ''' alratra-upload url user password archive-folder: the settings and records of UseAlratra; AlratraDataExport's
-    ''' UploadData for this week then writes the trays file to the archive folder and uploads it to the ALRATRA upload
-    ''' stand-in (stubs/AlratraUpload) at url. No packs are made here, so the file holds its header line only.
+    ''' alratra-upload url user password archive-folder: the settings and records of UseAlratra and AlratraPacks;
+    ''' AlratraDataExport's UploadData for this week then writes the trays file (a line of the three packs) to the archive
+    ''' folder and uploads it to the ALRATRA upload stand-in (stubs/AlratraUpload) at url.
     ''' </summary>
     Public Function AlratraUploadCommand(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
         If args.Length < 4 Then
             Console.Error.WriteLine("usage: alratra-upload url user password archive-folder")
             Return 2
         End If
-        UseAlratra(sysArgs, args(0), args(1), args(2), args(3), DateTime.Now.ToString("HHmmss"))
+        Dim stamp As String = DateTime.Now.ToString("HHmmss")
+        UseAlratra(sysArgs, args(0), args(1), args(2), args(3), stamp)
+        AlratraPacks(sysArgs, stamp)
 
         Dim export As New AlratraDataExport(sysArgs)
         AddHandler export.ReportProgress, Sub(p, m) Console.Write(m)
@@ -334,6 +388,28 @@ Public Module Accounting
             .AlratraExportPackerId = CInt(packer.ID)
             .AlratraSeasonId = CInt(season.ID)
         End With
+    End Sub
+
+    ''' <summary>
+    ''' Three packs packed today in UseAlratra's packhouse PH{stamp}: product K{stamp} (kiwifruit V{stamp}, size 33, grade
+    ''' G{stamp} of ALRATRA code C1) from grower GR{stamp}'s planting of growing method M{stamp}.
+    ''' </summary>
+    Public Sub AlratraPacks(ByVal sysArgs As ISystemArguments, ByVal stamp As String)
+        Dim produce = PackingLine.Insert(sysArgs, "Produce", "ProduceCode", "P" & stamp, "ProduceDescription", "Kiwifruit")
+        Dim variety = PackingLine.Insert(sysArgs, "Variety", "ProduceId", produce, "VarietyCode", "V" & stamp, "VarietyDescription", "Hayward")
+        Dim grade = PackingLine.Insert(sysArgs, "Grade", "GradeCode", "G" & stamp, "GradeDescription", "Class 1", "ALRATRACode", "C1")
+        Dim size = PackingLine.Insert(sysArgs, "ProductSize", "ProduceId", produce, "ProductSizeCode", "33", "ProductSizeDescription", "Count 33")
+        Dim product = PackingLine.Insert(sysArgs, "Product", "ProduceId", produce, "VarietyId", variety, "GradeId", grade, "ProductSizeId", size,
+            "ProductCode", "K" & stamp, "ProductDescription", "Hayward count 33", "InwardsProduct", 0)
+        Dim method = PackingLine.Insert(sysArgs, "GrowingMethod", "Code", "M" & stamp, "Description", "Conventional")
+        Dim grower = PackingLine.Insert(sysArgs, "Supplier", "SupplierCode", "GR" & stamp, "SupplierDescription", "Kiwi Grower")
+        Dim orchard = PackingLine.Insert(sysArgs, "SupplierModule", "SupplierId", grower, "SupplierModuleCode", "O" & stamp)
+        Dim planting = PackingLine.Insert(sysArgs, "Planting", "SupplierModuleId", orchard, "ProduceId", produce, "VarietyId", variety,
+            "PlantingCode", "PL" & stamp, "GrowingMethodId", method)
+        Dim facility = CInt(sysArgs.Db.ExecuteScalar(sysArgs.Db.GetSqlStringCommand($"SELECT FacilityId FROM Facility WHERE FacilityCode = 'PH{stamp}'")))
+        For i As Integer = 1 To 3
+            PackingLine.Insert(sysArgs, "Pack", "PackedOnDate", Today.ToString("yyyyMMdd"), "ProductID", product, "PlantingID", planting, "FacilityId", facility, "Weight", 10D)
+        Next
     End Sub
 
 #End Region

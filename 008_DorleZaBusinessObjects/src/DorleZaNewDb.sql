@@ -6479,3 +6479,59 @@ FROM [dbo].[Pack]
   LEFT JOIN [dbo].[PrintingStationArea] ON Pack.PrintingStationAreaId = PrintingStationArea.PrintingStationAreaId
   LEFT JOIN [dbo].[PrintingStation] ON PrintingStationArea.PringtingStationId = PrintingStation.PrintingStationID;
 GO
+-- issue 24, BusinessCentralExport's sales credits (010 BcSalesCredit): a credit note's header rows (one per credit note
+-- line, filtered on UnitPrice) with its order's customer, trader and date, and the lines it sends (each credited order
+-- line's product at the credit's rate). The return facility is the credit note's; the currency the credit's. No table
+-- ties a credit note line to a sub-variety, so SubVarietyCode is NULL (as vw_BcInvoiceLineDimension's).
+CREATE VIEW [dbo].[vw_InvoiceLinesCredits] AS
+SELECT cn.[CreditNoteID] AS [Id], cn.[CreditRef] AS [InvoiceNumber], c.[CustomerCode] AS [Code], cn.[CreditDate] AS [InvoiceDate],
+  t.[TraderCode], cur.[CurrencyCode], f.[FacilityCode] AS [ReturnFacilityCode], e.[EntityCode] AS [CustomerEntityCode],
+  o.[OrderDate], cnl.[Rate] AS [UnitPrice]
+FROM [dbo].[CreditNoteLine] cnl
+  INNER JOIN [dbo].[CreditNote] cn ON cn.[CreditNoteID] = cnl.[CreditNoteId]
+  INNER JOIN [dbo].[Order] o ON o.[OrderID] = cn.[OrderId]
+  INNER JOIN [dbo].[Customer] c ON c.[CustomerID] = o.[CustomerID]
+  LEFT JOIN [dbo].[Trader] t ON t.[TraderId] = o.[TraderId]
+  LEFT JOIN [dbo].[Currency] cur ON cur.[CurrencyId] = cn.[CreditCurrencyId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = cn.[FacilityId]
+  LEFT JOIN [dbo].[Entity] e ON e.[EntityId] = c.[EntityID]
+WHERE cnl.[DeletedDate] = '20991231' AND cn.[DeletedDate] = '20991231';
+GO
+CREATE VIEW [dbo].[vw_BcCreditLineDimension] AS
+SELECT cnl.[CreditNoteId] AS [CreditNoteID], ol.[LineNumber], CAST(NULL AS NVARCHAR(20)) AS [SubVarietyCode],
+  ab.[AccountingBranchCode], sm.[SupplierModuleCode], p.[ProductCode], p.[ProductDescription], cnl.[Quantity],
+  cnl.[Rate] AS [PricePerUnit], u.[UnitOfMeasureCode]
+FROM [dbo].[CreditNoteLine] cnl
+  INNER JOIN [dbo].[OrderLine] ol ON ol.[OrderLineID] = cnl.[OrderLineId]
+  INNER JOIN [dbo].[Order] o ON o.[OrderID] = ol.[OrderID]
+  INNER JOIN [dbo].[Product] p ON p.[ProductId] = ol.[ProductID]
+  LEFT JOIN [dbo].[AccountingBranch] ab ON ab.[AccountingBranchId] = p.[AccountingBranchId]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = o.[SupplierModuleId]
+  LEFT JOIN [dbo].[UnitOfMeasure] u ON u.[UnitOfMeasureId] = p.[DefaultUnitOfMeasureId]
+WHERE cnl.[DeletedDate] = '20991231';
+GO
+-- issue 24, BusinessCentralExport's grower payment invoices (010 BcGrowerInvoiceDataFetch.FetchGrowerInvoices, for
+-- BcGrowerInvoice): a payment invoice's lines with its grower (the invoice's supplier, with the supplier's GL code and
+-- description), the line product's grade, size and unit of measure, the sub-variety of the line's planting, the
+-- invoice's supplier module, and its packrun's facility with that facility's accounting branch (as
+-- FetchGrowerInvoiceCosts takes them).
+CREATE VIEW [dbo].[vw_BcGrowerInvoices] AS
+SELECT pi.[PaymentInvoiceId], pi.[InvoiceNumber], s.[SupplierCode], s.[SupplierDescription], pi.[InvoiceDate], pi.[CreatedDateTime],
+  f.[FacilityCode], pil.[Rate], pil.[Quantity], sv.[SubVarietyCode], sv.[SubVarietyDescription], ab.[AccountingBranchCode],
+  sm.[SupplierModuleCode], g.[GradeDescription], ps.[ProductSizeDescription], u.[UnitOfMeasureCode] AS [UOM], s.[GLCode],
+  s.[GLDescription]
+FROM [dbo].[PaymentInvoiceLine] pil
+  INNER JOIN [dbo].[PaymentInvoice] pi ON pi.[PaymentInvoiceId] = pil.[PaymentInvoiceId]
+  INNER JOIN [dbo].[Supplier] s ON s.[SupplierId] = pi.[SupplierId]
+  LEFT JOIN [dbo].[Product] p ON p.[ProductId] = pil.[ProductId]
+  LEFT JOIN [dbo].[Grade] g ON g.[GradeId] = p.[GradeId]
+  LEFT JOIN [dbo].[ProductSize] ps ON ps.[ProductSizeId] = p.[ProductSizeId]
+  LEFT JOIN [dbo].[UnitOfMeasure] u ON u.[UnitOfMeasureId] = p.[DefaultUnitOfMeasureId]
+  LEFT JOIN [dbo].[Planting] pl ON pl.[PlantingId] = pil.[PlantingId]
+  LEFT JOIN [dbo].[SubVariety] sv ON sv.[SubVarietyId] = pl.[SubVarietyId]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = pi.[SupplierModuleId]
+  LEFT JOIN [dbo].[Packrun] pr ON pr.[PackrunId] = pi.[PackrunId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = pr.[FacilityId]
+  LEFT JOIN [dbo].[AccountingBranch] ab ON ab.[AccountingBranchId] = f.[AccountingBranchId]
+WHERE pil.[DeletedDate] = '20991231' AND pi.[DeletedDate] = '20991231';
+GO

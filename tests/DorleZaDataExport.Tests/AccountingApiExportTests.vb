@@ -94,6 +94,64 @@ Public Class AccountingApiExportTests
     End Sub
 
     <Fact>
+    Public Sub BusinessCentralExportPostsASalesCreditAsACreditMemoAndMarksItExported()
+        Using ledger As New BusinessCentralStandIn.Server("http://127.0.0.1:0", "dorleza", "s3cret")
+            DorleZaExamples.Accounting.UseBusinessCentral(_sysArgs, ledger.Url, "dorleza", "s3cret", "Produce Co")
+            Dim creditId = DorleZaExamples.Accounting.MakeSalesCredit(_sysArgs, DorleZaExamples.Accounting.MakeSalesInvoice(_sysArgs, "200003"), "200003")
+            ' The accounting export's row of a credit note: its id, of type 2.
+            Dim rows As New DataTable()
+            rows.Columns.Add("Id", GetType(Integer))
+            rows.Columns.Add("TypeId", GetType(Integer))
+            rows.Rows.Add(creditId, 2)
+
+            Dim result = New DorleZa.DataExport.BusinessCentralExport(_sysArgs).Export(rows)
+
+            Assert.True(result.Result = IMethodResult.MethodResultStatus.Successful, result.ErrorMessage)
+            Dim sent = ledger.Records("Produce Co", "integrationTransactions").Single()
+            Assert.Equal("Sales Document", CStr(sent("type")))
+            Dim doc = Newtonsoft.Json.Linq.JObject.Parse(CStr(sent("payload")))
+            Assert.Equal({"Credit Memo", "C200003", "FC200003", Today.ToString("yyyy-MM-dd")},
+                         {"documentType", "documentNumber", "sellToCustomerNumber", "postingDate"}.Select(Function(k) CStr(doc(k))).ToArray())
+            Dim line = doc("salesLines").Single()
+            Assert.Equal({"10000", "41100", "TRAY200003 - Apples tray"}, {"lineNumber", "number", "description"}.Select(Function(k) CStr(line(k))).ToArray())
+            Assert.Equal({12.5D, 2D}, {CDec(line("unitPrice")), CDec(line("quantity"))})
+            Dim credit As New CreditNote(_sysArgs)
+            Assert.Equal(IMethodResult.MethodResultStatus.Success, credit.OpenRecord(creditId).Result)
+            Assert.True(credit.Exported)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BusinessCentralExportPostsAGrowerPaymentInvoiceAsAPurchaseInvoiceAndMarksItExported()
+        Using ledger As New BusinessCentralStandIn.Server("http://127.0.0.1:0", "dorleza", "s3cret")
+            DorleZaExamples.Accounting.UseBusinessCentral(_sysArgs, ledger.Url, "dorleza", "s3cret", "Produce Co")
+            Dim invoiceId = DorleZaExamples.Accounting.MakeGrowerInvoice(_sysArgs, "200004")
+            ' The accounting export's row of a grower payment invoice: its id, of type 5.
+            Dim rows As New DataTable()
+            rows.Columns.Add("Id", GetType(Integer))
+            rows.Columns.Add("TypeId", GetType(Integer))
+            rows.Rows.Add(invoiceId, 5)
+
+            Dim result = New DorleZa.DataExport.BusinessCentralExport(_sysArgs).Export(rows)
+
+            Assert.True(result.Result = IMethodResult.MethodResultStatus.Successful, result.ErrorMessage)
+            Dim sent = ledger.Records("Produce Co", "integrationTransactions").Single()
+            Assert.Equal("Purchase Document", CStr(sent("type")))
+            Dim doc = Newtonsoft.Json.Linq.JObject.Parse(CStr(sent("payload")))
+            Assert.Equal({"Invoice", "GPP200004", "GR200004", Today.ToString("yyyy-MM-dd")},
+                         {"documentType", "documentNumber", "buyFromVendorNumber", "documentDate"}.Select(Function(k) CStr(doc(k))).ToArray())
+            ' The grower has no GL code, so the line takes the grower payment GL code.
+            Dim line = doc("purchaseLines").Single()
+            Assert.Equal({"10000", "50000", " - Export - Count 36", "Unit"},
+                         {"lineNumber", "number", "description", "unitOfMeasureCode"}.Select(Function(k) CStr(line(k))).ToArray())
+            Assert.Equal({2.5D, 100D}, {CDec(line("directUnitCost")), CDec(line("quantity"))})
+            Dim invoice As New PaymentInvoice(_sysArgs)
+            Assert.Equal(IMethodResult.MethodResultStatus.Success, invoice.OpenRecord(invoiceId).Result)
+            Assert.True(invoice.Exported)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub BusinessCentralExportFailsAndMarksNothingWhenTheTokenIsRefused()
         Using ledger As New BusinessCentralStandIn.Server("http://127.0.0.1:0", "dorleza", "s3cret")
             DorleZaExamples.Accounting.UseBusinessCentral(_sysArgs, ledger.Url, "dorleza", "wrong", "Produce Co")
@@ -114,6 +172,7 @@ Public Class AccountingApiExportTests
         Using alratra As New AlratraUploadStandIn.Server("http://127.0.0.1:0", "packhouse", "pw")
             Dim archive = IO.Path.Combine(IO.Path.GetTempPath(), "alratra-" & Guid.NewGuid().ToString("N"))
             DorleZaExamples.Accounting.UseAlratra(_sysArgs, alratra.Url, "packhouse", "pw", archive, "400001")
+            DorleZaExamples.Accounting.AlratraPacks(_sysArgs, "400001")
 
             Dim result = New DorleZa.DataExport.AlratraDataExport(_sysArgs).UploadData(Today.AddDays(-7), Today)
 
@@ -122,7 +181,12 @@ Public Class AccountingApiExportTests
             Assert.Matches("^AICPKR_A\d\dPK400001_\d{8}_\d{6}\.csv$", sent.Key)
             Dim archived = IO.Directory.GetFiles(archive).Single()
             Assert.Equal(IO.File.ReadAllText(archived), AlratraUploadStandIn.Server.Text(sent.Value))
-            Assert.StartsWith("season,packercode,grower,variety,growmethod,packdate,size,class,trays", AlratraUploadStandIn.Server.Text(sent.Value))
+            Dim season As New Season(_sysArgs)
+            Assert.Equal(IMethodResult.MethodResultStatus.Success, season.OpenRecord(Registry.AppReg(_sysArgs).AlratraSeasonId).Result)
+            ' The header, then the three packs' trays of the day, grower, product and growing method.
+            Assert.Equal({"season,packercode,grower,variety,growmethod,packdate,size,class,trays",
+                          $"{season.AlratraSeason},PK400001,GR400001,V400001,M400001,{Today:dd/MM/yyyy},33,C1,3"},
+                         AlratraUploadStandIn.Server.Text(sent.Value).Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries))
         End Using
     End Sub
 

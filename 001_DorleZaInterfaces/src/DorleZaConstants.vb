@@ -244,6 +244,8 @@ Public Class DorleZaConstants
     ''' the packs it imports onto their pallet.
     ''' ScanPalletOntoTruck (TruckLoadPallet's loading of pallets) is the LoadTruck that puts them on the truck load, and
     ''' RemovePalletFromTruck (TruckLoadPallet.RemovePalletFromTruck) the UnLoadTruck that records their removal.
+    ''' UseScrapPacks and NotUsed, on whose header the data service's part tips (SplitPallet, SplitBin) move packs onto a new
+    ''' pallet (Pallet.MovePacksToPallet), are the PalletisePack that moves them.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -582,7 +584,7 @@ Public Class DorleZaConstants
         UpdatePicker = 64
         UpgradePack = 402
         UpliftFromDespatch = 403
-        UseScrapPacks = 404
+        UseScrapPacks = PalletisePack
         WeightAdjustment = 405
         Write_Off_Pack = 406
         Write_Off_Unpalletise = 407
@@ -628,7 +630,7 @@ Public Class DorleZaConstants
         TransPack1to1 = 445
         ReturnToSupplier = 446
         ReceiptPallet = 447
-        NotUsed = 448
+        NotUsed = PalletisePack
     End Enum
 #End Region
 

@@ -456,10 +456,11 @@ Partial Public Class TransactionManager
                                                   methodResult.ErrorMessage))
             End If
 
-            ' Only Tip_Pallet records a packrun on the pallet. Every other transaction type
+            ' Only Tip_Pallet records a packrun on the pallet, and UntipPallet keeps the one it
+            ' is untipped from (Pallet.UntipPalletsFromPackrun). Every other transaction type
             ' writes -1 to TippedPackrunId.
             Select Case processObjects.TransHeader.TransTypeId
-                Case DorleZaConstants.TransTypeIndex.Tip_Pallet
+                Case DorleZaConstants.TransTypeIndex.Tip_Pallet, DorleZaConstants.TransTypeIndex.UntipPallet
                     .TippedPackrunId = tranPallet.TippedPackrunId
                 Case Else
                     .TippedPackrunId = -1

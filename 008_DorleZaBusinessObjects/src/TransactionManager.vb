@@ -160,7 +160,7 @@ Partial Public Class TransactionManager
                 Case TransTypeIndex.ReceiptBin
                     If Not Process_BinReceipt(processObjects, errMsg) Then Throw New ArgumentException(errMsg)
                 Case TransTypeIndex.TipBin,
-                    TransTypeIndex.TipWholeBin
+                    TransTypeIndex.TipWholeBin, TransTypeIndex.UntipPallet
                     If UseBulkMethods Then
                         If Not Process_BulkBinTip(processObjects, errMsg) Then Throw New ArgumentException(errMsg)
                     Else
@@ -245,7 +245,7 @@ Partial Public Class TransactionManager
                     If Not Process_PalletDelete(processObjects, errMsg) Then Throw New ArgumentException(errMsg)
                 Case TransTypeIndex.DeleteDespatch
                     If Not Process_DespatchDelete(processObjects, errMsg) Then Throw New ArgumentException(errMsg)
-                Case TransTypeIndex.PackUngrade, TransTypeIndex.PackChangePack
+                Case TransTypeIndex.PackUngrade, TransTypeIndex.PackChangePack, TransTypeIndex.UntipPack
                     If UseBulkMethods Then
                         If Not Process_BulkPackTip(processObjects, errMsg) Then Throw New ArgumentException(errMsg)
                     Else

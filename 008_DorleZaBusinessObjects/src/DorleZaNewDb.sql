@@ -6152,3 +6152,10 @@ FROM [dbo].[Pack] pk
 WHERE plt.[IsBinPalletType] = 1 AND pa.[TippedPackrunId] > 0
 GROUP BY pk.[BatchId];
 GO
+-- #18 CreateReocurringPackrun: vw_PackrunGraderCodes, the graders of a packrun, whose codes Packrun.FetchList (the check for
+-- today's packrun of a recurring grader) adds to each packrun it lists.
+CREATE VIEW [dbo].[vw_PackrunGraderCodes] AS
+SELECT PackrunToGrader.PackrunId, Grader.GraderCode, Grader.GraderDescription, Grader.GraderId
+FROM [dbo].[PackrunToGrader]
+  INNER JOIN [dbo].[Grader] ON Grader.GraderId = PackrunToGrader.GraderId;
+GO

@@ -121,8 +121,9 @@ Partial Public Class Packrun
             ' Pallet is left-joined, so there is one row per tipped pallet before grouping.
             ' TippedBins counts distinct pallets and is 0 for runs with none. SUM(DISTINCT) keeps
             ' the batch totals from being multiplied by that fan-out: with 3 pallets and BatchBins
-            ' 20, the result is 20 rather than 60. Inner joins on Order, PackrunPaymentType,
-            ' Season, Batch, Facility and CustomerGroup drop runs with no match. The nested ON
+            ' 20, the result is 20 rather than 60. Inner joins on Season, Batch and Facility drop
+            ' runs with no match; a run of no order, payment type or customer group (-1, as
+            ' Grader.CreateReoccuringPackrunByGrader makes one) is still listed. The nested ON
             ' clauses attach the Marketer/Supplier/Planting chain through a RIGHT OUTER JOIN, so
             ' runs without that chain are still listed.
             sqlCommand = "SELECT Packrun.PackrunId AS ID, Packrun.PackrunCode + ' - ' + Batch.BatchCode AS Description, '' AS Grader, '' AS GraderId, Packrun.Active, Packrun.BatchId, Batch.BatchCode AS Batch, [Order].OrderNumber, Packrun.PlantingId, Planting.PlantingCode AS Planting, Packrun.FacilityId" & extraColumns & ", Packrun.Comments, Packrun.StartDateTime AS [Start Date Time], Packrun.StartDateTime AS [Start Time], Packrun.EndDateTime AS [End Date Time], Packrun.EndDateTime AS [End Time], COUNT(DISTINCT Pallet.PalletId) AS TippedBins, SUM(DISTINCT ISNULL(vw_BatchReceiptedBins.BatchBins, 0)) AS [Batch Receipted Bins], SUM(DISTINCT ISNULL(vw_BatchTippedBins.TippedBatchBins, 0)) AS [Batch Tipped Bins], SUM(DISTINCT ISNULL(vw_BatchReceiptedBins.BatchBins, 0)) - SUM(DISTINCT ISNULL(vw_BatchTippedBins.TippedBatchBins, 0)) AS [Batch Remaining Bins], Packrun.ProductOwnerID, Packrun.PackrunTypeID, Packrun.PackrunGroupID, ProductOwner.ProductOwnerCode AS [Product Owner], PackrunGroup.PackrunGroupDescription AS [Group], PackrunType.PackrunTypeDescription AS Type, Packrun.PackrunStatusID, PackrunStatus.PackrunStatusDescription AS Status, Packrun.DeletedDate AS [Deleted Date], Packrun.ConcurTimeStamp AS [Concur Time Stamp], Packrun.PaymentRunID, PaymentRun.PaymentRunNumber AS [Payment Run], CustomerGroup.CustomerGroupID, CustomerGroup.CustomerGroupDescription AS [Customer Group], Supplier.SupplierDescription, SupplierModule.SupplierModuleDescription, Packrun.ApprovedForWebPortal, Packrun.HarvestDate AS [Harvest Date], Packrun.ValidateHarvestDate AS [Validate Harvest Date], Packrun.TippedQuantity as [Manual Tipped Quantity], Packrun.FruitTipped as [Fruit Tipped], Packrun.Inweight as [Product In (Kgs)], '' AS [Charge Type], Packrun.EdiSent AS [Edi Sent], Facility.FacilityCode AS [Facility Code], Facility.FacilityDescription AS [Facility Description], Season.SeasonCode AS Season" &
@@ -130,12 +131,12 @@ Partial Public Class Packrun
                         " FROM Marketer INNER JOIN SupplierModule INNER JOIN " &
                                                  "Planting ON SupplierModule.SupplierModuleId = Planting.SupplierModuleId INNER JOIN " &
                                                  "Supplier ON SupplierModule.SupplierId = Supplier.SupplierId ON Marketer.MarketerId = Supplier.MarketerId RIGHT OUTER JOIN " &
-                                                 "Packrun INNER JOIN PackrunPaymentType ON Packrun.PackrunPaymentTypeId = PackrunPaymentType.PackrunPaymentTypeId INNER JOIN " &
+                                                 "Packrun LEFT OUTER JOIN PackrunPaymentType ON Packrun.PackrunPaymentTypeId = PackrunPaymentType.PackrunPaymentTypeId INNER JOIN " &
                                                  "Planting AS Planting_1 ON Packrun.PlantingId = Planting_1.PlantingId INNER JOIN " &
-                                                 "Season ON Planting_1.SeasonId = Season.SeasonId INNER JOIN " &
+                                                 "Season ON Planting_1.SeasonId = Season.SeasonId LEFT OUTER JOIN " &
                                                  "[Order] ON [Order].OrderID = Packrun.OrderId INNER JOIN " &
                                                  "Batch ON Packrun.BatchId = Batch.BatchId INNER JOIN " &
-                                                 "Facility ON Packrun.FacilityId = Facility.FacilityId INNER JOIN " &
+                                                 "Facility ON Packrun.FacilityId = Facility.FacilityId LEFT OUTER JOIN " &
                                                  "CustomerGroup ON Packrun.CustomerGroupId = CustomerGroup.CustomerGroupID LEFT OUTER JOIN " &
                                                  "Market ON Packrun.MarketId = Market.MarketId LEFT OUTER JOIN " &
                                                  "vw_BatchTippedBins On Batch.BatchId = vw_BatchTippedBins.BatchId LEFT OUTER JOIN " &
@@ -158,12 +159,12 @@ Partial Public Class Packrun
                             " FROM Marketer INNER JOIN SupplierModule INNER JOIN " &
                                                      "Planting ON SupplierModule.SupplierModuleId = Planting.SupplierModuleId INNER JOIN " &
                                                      "Supplier ON SupplierModule.SupplierId = Supplier.SupplierId ON Marketer.MarketerId = Supplier.MarketerId RIGHT OUTER JOIN " &
-                                                     "Packrun INNER JOIN PackrunPaymentType ON Packrun.PackrunPaymentTypeId = PackrunPaymentType.PackrunPaymentTypeId INNER JOIN " &
+                                                     "Packrun LEFT OUTER JOIN PackrunPaymentType ON Packrun.PackrunPaymentTypeId = PackrunPaymentType.PackrunPaymentTypeId INNER JOIN " &
                                                      "Planting AS Planting_1 ON Packrun.PlantingId = Planting_1.PlantingId INNER JOIN " &
-                                                     "Season ON Planting_1.SeasonId = Season.SeasonId INNER JOIN " &
+                                                     "Season ON Planting_1.SeasonId = Season.SeasonId LEFT OUTER JOIN " &
                                                      "[Order] ON [Order].OrderID = Packrun.OrderId INNER JOIN " &
                                                      "Batch ON Packrun.BatchId = Batch.BatchId INNER JOIN " &
-                                                     "Facility ON Packrun.FacilityId = Facility.FacilityId INNER JOIN " &
+                                                     "Facility ON Packrun.FacilityId = Facility.FacilityId LEFT OUTER JOIN " &
                                                      "CustomerGroup ON Packrun.CustomerGroupId = CustomerGroup.CustomerGroupID LEFT OUTER JOIN " &
                                                      "Market ON Packrun.MarketId = Market.MarketId LEFT OUTER JOIN " &
                                                      "Pallet ON Packrun.PackrunId = Pallet.TippedPackrunId ON Planting.PlantingId = Packrun.PlantingId LEFT OUTER JOIN " &

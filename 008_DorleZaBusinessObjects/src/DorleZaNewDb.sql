@@ -6535,3 +6535,10 @@ FROM [dbo].[PaymentInvoiceLine] pil
   LEFT JOIN [dbo].[AccountingBranch] ab ON ab.[AccountingBranchId] = f.[AccountingBranchId]
 WHERE pil.[DeletedDate] = '20991231' AND pi.[DeletedDate] = '20991231';
 GO
+-- #18 CreateReocurringPackrun: vw_PackrunGraderCodes, the graders of a packrun, whose codes Packrun.FetchList (the check for
+-- today's packrun of a recurring grader) adds to each packrun it lists.
+CREATE VIEW [dbo].[vw_PackrunGraderCodes] AS
+SELECT PackrunToGrader.PackrunId, Grader.GraderCode, Grader.GraderDescription, Grader.GraderId
+FROM [dbo].[PackrunToGrader]
+  INNER JOIN [dbo].[Grader] ON Grader.GraderId = PackrunToGrader.GraderId;
+GO

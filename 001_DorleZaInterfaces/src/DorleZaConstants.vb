@@ -244,6 +244,10 @@ Public Class DorleZaConstants
     ''' the packs it imports onto their pallet.
     ''' ScanPalletOntoTruck (TruckLoadPallet's loading of pallets) is the LoadTruck that puts them on the truck load, and
     ''' RemovePalletFromTruck (TruckLoadPallet.RemovePalletFromTruck) the UnLoadTruck that records their removal.
+    ''' ProcessReworks (ReworkRun.ProcessReworkOperation, a rework run pack's result and its pack's status) is the ReworkPack
+    ''' whose handler records a result other than NotProcessed; PackDowngrade (Pack.ReworkPacks for a pallet's bulk downgrade
+    ''' or waste) is the PackRework that rewrites the packs' product and dates. UnPalletisePack (Pallet.UnPalletisePack(s),
+    ''' packs taken off their pallet) is the PalletUnPalletise for which the bulk palletise handler clears the pack's pallet.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -408,7 +412,7 @@ Public Class DorleZaConstants
         PackDespatch = 21
         PackDespatchCreation = 250
         PackDespatchDeletion = 251
-        PackDowngrade = 252
+        PackDowngrade = PackRework
         PackIntoInventory = NewPack
         PackModify = 254
         PackPack = 255
@@ -493,7 +497,7 @@ Public Class DorleZaConstants
         ProcessingLineScaleProduction = 323
         ProcessingLineSerialProduction = 324
         ProcessPackaging = 325
-        ProcessReworks = 326
+        ProcessReworks = ReworkPack
         ProduceDespatch = 327
         ProduceDespatchCancel = 328
         ProductReceipt = 329
@@ -574,7 +578,7 @@ Public Class DorleZaConstants
         UnLoadTruck = 396
         Unpack = 397
         UnpackReversal = 398
-        UnPalletisePack = 399
+        UnPalletisePack = PalletUnPalletise
         UnreceiptBin = 13
         UntipPack = 34
         UntipPallet = 400

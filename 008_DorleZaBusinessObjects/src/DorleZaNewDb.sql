@@ -6152,3 +6152,7 @@ FROM [dbo].[Pack] pk
 WHERE plt.[IsBinPalletType] = 1 AND pa.[TippedPackrunId] > 0
 GROUP BY pk.[BatchId];
 GO
+-- #18 WastePack: the waste pallet, AppReg's WastePalletId (-2 unless set), to which ReworkRun.ProcessReworkOperation moves
+-- a wasted pack and whose packs Pallet.MovePacksToPallet takes without status checks.
+INSERT INTO [dbo].[Pallet] ([PalletId], [PalletNumber], [FullPalletNumber]) VALUES (-2, 'Waste', 'Waste');
+GO

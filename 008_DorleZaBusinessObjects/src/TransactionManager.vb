@@ -208,6 +208,9 @@ Partial Public Class TransactionManager
                     Else
                         If Not Process_PalletisePack(processObjects, errMsg) Then Throw New ArgumentException(errMsg)
                     End If
+                Case TransTypeIndex.PalletUnPalletise
+                    ' Only the bulk palletise handler takes packs off their pallet, for this type.
+                    If Not Process_BulkPalletisePack(processObjects, errMsg) Then Throw New ArgumentException(errMsg)
                 Case TransTypeIndex.AmendPallet
                     ' AmendPallet always uses the row-by-row palletise handler, even when bulk
                     ' methods are on.

@@ -33,6 +33,8 @@ Public Class HostedServiceFixture
         Application.SessionCache.DisableCache(App.SysArgs)
         ' A facility whose packer numbers its pallets and packs, the user's default facility.
         FacilityId = NewFacilityWithPacker(App.SysArgs)
+        ' The user is the service's, admin (1): the user settings below are read under its id (none without it).
+        App.AppUserId = 1
         Registry.UserReg(App.SysArgs).UserDefaultFacilityId = FacilityId
         ' The label printer, and the settings that send pack labels to it as a StarNet batch print service.
         Dim free As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)

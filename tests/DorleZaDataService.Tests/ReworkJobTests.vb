@@ -11,7 +11,7 @@ Partial Public Class HostedServiceTests
     <Fact>
     Public Sub WastingAReworkRunsPackPutsItWastedOnTheWastePalletAndRefusesItAgain()
         Dim args = _host.App.SysArgs
-        Dim runId As Integer = _host.Service.CreateReworkRun()
+        Dim runId As Integer = NewReworkRun("0")
         Dim errMsg As String = "", pack As Pack = Nothing
         HostedServiceFixture.Succeeded(New Pack(args).CreatePacks(NewPackJob(), errMsg, pack, PackStatus.PackStatusIndex.Instore))
         Assert.True(_host.Service.AddPackToReworkRun(pack.LookupField, runId))
@@ -29,7 +29,7 @@ Partial Public Class HostedServiceTests
     Public Sub DowngradingMakesAPackOfTheDowngradeProductOnTheRunAndPalletAndRefusesAnUnknownProduct()
         Dim args = _host.App.SysArgs
         ' A run holding an instore pack, a lower product to downgrade to, and a pallet for the downgraded packs.
-        Dim runId As Integer = _host.Service.CreateReworkRun()
+        Dim runId As Integer = NewReworkRun("-1")
         Dim errMsg As String = "", pack As Pack = Nothing
         HostedServiceFixture.Succeeded(New Pack(args).CreatePacks(NewPackJob(), errMsg, pack, PackStatus.PackStatusIndex.Instore))
         Assert.True(_host.Service.AddPackToReworkRun(pack.LookupField, runId))
@@ -100,5 +100,19 @@ Partial Public Class HostedServiceTests
         Assert.Equal("False", _host.Service.ScanPackToPallet("NOPAL1", second.LookupField, allowMixed, errMsg, palletPacks, False, "station1", False, failedRepalletisation))
         Assert.StartsWith("Could not open Pallet record:", errMsg)
     End Sub
+
+    ''' <summary>
+    ''' An open rework run of the facility as CreateReworkRun makes one, but of a code below 1, so that the run which
+    ''' CreateReworkRun numbers first in the catalog is still "1" (PackingLineJobTests), whichever test runs first.
+    ''' </summary>
+    Private Function NewReworkRun(code As String) As Integer
+        Dim run As New ReworkRun(_host.App.SysArgs)
+        run.AddNew()
+        run.ReworkRunCode = code
+        run.StartDateTime = Now
+        run.FacilityId = _host.FacilityId
+        HostedServiceFixture.Succeeded(run.SaveRecord())
+        Return CInt(run.ID)
+    End Function
 
 End Class

@@ -6542,3 +6542,7 @@ SELECT PackrunToGrader.PackrunId, Grader.GraderCode, Grader.GraderDescription, G
 FROM [dbo].[PackrunToGrader]
   INNER JOIN [dbo].[Grader] ON Grader.GraderId = PackrunToGrader.GraderId;
 GO
+-- #18 WastePack: the waste pallet, AppReg's WastePalletId (-2 unless set), to which ReworkRun.ProcessReworkOperation moves
+-- a wasted pack and whose packs Pallet.MovePacksToPallet takes without status checks.
+INSERT INTO [dbo].[Pallet] ([PalletId], [PalletNumber], [FullPalletNumber]) VALUES (-2, 'Waste', 'Waste');
+GO

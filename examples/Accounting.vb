@@ -65,7 +65,7 @@ Public Module Accounting
 
     ''' <summary>
     ''' bc-export url client-id secret company: one sales invoice (as myob-advance-export makes it), a credit note on its
-    ''' order (MakeSalesCredit) and a grower's payment invoice (MakeGrowerInvoice) exported through BusinessCentralExport to
+    ''' order (MakeSalesCredit), a grower's payment invoice (MakeGrowerInvoice) and a purchase order (MakePurchaseOrder) exported through BusinessCentralExport to
     ''' the stand-in; each is then marked exported, the sales invoice's despatch sent to accounts.
     ''' </summary>
     Public Function BusinessCentralExportCommand(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
@@ -79,16 +79,17 @@ Public Module Accounting
         Dim invoiceId As Integer = MakeSalesInvoice(sysArgs, stamp)
         Dim rows As DataTable = SalesInvoiceLinesToExport(sysArgs, invoiceId)
         Console.WriteLine("exporting invoice {0}: {1} line(s)", rows.Rows(0)("InvoiceNumber"), rows.Rows.Count)
-        ' The export's rows of the credit note (type 2) and the grower's payment invoice (type 5): their ids.
+        ' The export's rows of the credit note (type 2), the purchase order (type 4) and the grower's payment invoice (type 5): their ids.
         Dim creditId As Integer = MakeSalesCredit(sysArgs, invoiceId, stamp)
         Dim growerInvoiceId As Integer = MakeGrowerInvoice(sysArgs, stamp)
-        For Each typeAndId In {({2, creditId}), ({5, growerInvoiceId})}
+        Dim purchaseOrderId As Integer = MakePurchaseOrder(sysArgs, "O" & stamp)
+        For Each typeAndId In {({2, creditId}), ({4, purchaseOrderId}), ({5, growerInvoiceId})}
             Dim row As DataRow = rows.NewRow()
             row("TypeId") = typeAndId(0)
             row("Id") = typeAndId(1)
             rows.Rows.Add(row)
         Next
-        Console.WriteLine("and credit note C{0} ({1}), grower payment invoice P{0} ({2})", stamp, creditId, growerInvoiceId)
+        Console.WriteLine("and credit note C{0} ({1}), grower payment invoice P{0} ({2}), purchase order POO{0} ({3})", stamp, creditId, growerInvoiceId, purchaseOrderId)
 
         Dim result As IMethodResult = New BusinessCentralExport(sysArgs).Export(rows)
         If result.Result <> IMethodResult.MethodResultStatus.Successful Then
@@ -104,6 +105,9 @@ Public Module Accounting
         Dim growerInvoice As New PaymentInvoice(sysArgs)
         Check(growerInvoice.OpenRecord(growerInvoiceId))
         Console.WriteLine("credit note {0} Exported={1}, grower payment invoice {2} Exported={3}", creditId, credit.Exported, growerInvoiceId, growerInvoice.Exported)
+        Dim purchaseOrder As New PurchaseOrder(sysArgs)
+        Check(purchaseOrder.OpenRecord(purchaseOrderId))
+        Console.WriteLine("purchase order {0} Exported={1}", purchaseOrderId, purchaseOrder.Exported)
         Return 0
     End Function
 
@@ -330,6 +334,28 @@ Public Module Accounting
             "InvoiceDate", Today.ToString("yyyyMMdd"))
         PackingLine.Insert(sysArgs, "PaymentInvoiceLine", "PaymentInvoiceId", invoice, "ProductId", product, "Quantity", 100D, "Rate", 2.5D, "Total", 250D)
         Return invoice
+    End Function
+
+    ''' <summary>
+    ''' Grower GR{stamp}'s (no GL code of its own) purchase order PO{stamp} of today on a receipt from the grower into facility
+    ''' PF{stamp}: 50 of product PP{stamp} (grade Export, size Count 36, unit of measure Kgs, 1) at 3.20, and a sundry cost of
+    ''' 2 FRT{stamp} (freight, account 61000, per Bin) at 15. Returns the purchase order's id.
+    ''' </summary>
+    Public Function MakePurchaseOrder(ByVal sysArgs As ISystemArguments, ByVal stamp As String) As Integer
+        Dim grade = PackingLine.Insert(sysArgs, "Grade", "GradeCode", "GE" & stamp, "GradeDescription", "Export")
+        Dim size = PackingLine.Insert(sysArgs, "ProductSize", "ProductSizeCode", "36", "ProductSizeDescription", "Count 36")
+        Dim product = PackingLine.Insert(sysArgs, "Product", "ProductCode", "PP" & stamp, "ProductDescription", "Apples export 36", "GradeId", grade, "ProductSizeId", size)
+        Dim grower = PackingLine.Insert(sysArgs, "Supplier", "SupplierCode", "GR" & stamp, "SupplierDescription", "Hillside Growers")
+        Dim facility = PackingLine.Insert(sysArgs, "Facility", "FacilityCode", "PF" & stamp, "FacilityDescription", "Packhouse")
+        Dim receipt = PackingLine.Insert(sysArgs, "InwardsReceipt", "SupplierId", grower, "DestinationFacilityId", facility, "InwardsReceiptNumber", "R" & stamp,
+            "InwardsReceiptTypeId", CInt(InwardsReceiptType.InwardsReceiptTypeIndex.FromSupplier))
+        Dim order = PackingLine.Insert(sysArgs, "PurchaseOrder", "InwardsReceiptId", receipt, "PurchaseOrderNumber", "PO" & stamp, "InvoiceNumber", "PI" & stamp,
+            "InvoiceDate", Today.ToString("yyyyMMdd"))
+        PackingLine.Insert(sysArgs, "PurchaseOrderLine", "PurchaseOrderId", order, "ProductId", product, "Quantity", 50D, "Price", 3.2D, "UnitOfMeasureId", 1)
+        Dim freight = PackingLine.Insert(sysArgs, "SundryCostType", "SundryCostTypeCode", "FRT" & stamp, "SundryCostTypeDescription", "Freight",
+            "AccountingCode", "61000", "UnitOfMeasure", "Bin")
+        PackingLine.Insert(sysArgs, "PurchaseOrderSundryCost", "PurchaseOrderId", order, "SundryCostTypeId", freight, "Quantity", 2D, "PricePerUnit", 15D)
+        Return order
     End Function
 
 #End Region

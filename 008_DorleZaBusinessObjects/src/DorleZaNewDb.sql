@@ -6546,3 +6546,50 @@ GO
 -- a wasted pack and whose packs Pallet.MovePacksToPallet takes without status checks.
 INSERT INTO [dbo].[Pallet] ([PalletId], [PalletNumber], [FullPalletNumber]) VALUES (-2, 'Waste', 'Waste');
 GO
+-- issue 24, BusinessCentralExport's purchase orders (010 BcPurchaseOrder): a purchase order's header rows (one per
+-- purchase order line, filtered on UnitPrice) with its receipt's supplier (and the production company of the
+-- supplier's entity), receipt type and receiving facility, the lines it sends (each line's product grade and size, the
+-- line's unit of measure, the supplier's GL code and the facility's accounting branch) and its sundry costs (their
+-- cost type's accounting code and unit). No table ties a purchase order to a planting or an orchard, so
+-- SubVarietyCode, SubVarietyDescription and SupplierModuleCode are NULL.
+CREATE VIEW [dbo].[vw_InvoiceLinesPurchaseOrders] AS
+SELECT po.[PurchaseOrderId] AS [Id], po.[PurchaseOrderNumber], s.[SupplierCode] AS [Code], s.[SupplierDescription] AS [Supplier],
+  po.[InvoiceDate], po.[CreatedDateTime], po.[InvoiceNumber], f.[FacilityCode], ir.[InwardsReceiptTypeId],
+  e.[ProductionCompanyName], pol.[Price] AS [UnitPrice]
+FROM [dbo].[PurchaseOrderLine] pol
+  INNER JOIN [dbo].[PurchaseOrder] po ON po.[PurchaseOrderId] = pol.[PurchaseOrderId]
+  INNER JOIN [dbo].[InwardsReceipt] ir ON ir.[InwardsReceiptId] = po.[InwardsReceiptId]
+  INNER JOIN [dbo].[Supplier] s ON s.[SupplierId] = ir.[SupplierId]
+  LEFT JOIN [dbo].[Entity] e ON e.[EntityId] = s.[EntityId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = ir.[DestinationFacilityId]
+WHERE pol.[DeletedDate] = '20991231' AND po.[DeletedDate] = '20991231';
+GO
+CREATE VIEW [dbo].[vw_BcPurchaseOrderLineDimension] AS
+SELECT pol.[PurchaseOrderId], f.[FacilityCode], CAST(NULL AS NVARCHAR(20)) AS [SubVarietyCode],
+  CAST(NULL AS NVARCHAR(30)) AS [SupplierModuleCode], CAST(NULL AS NVARCHAR(MAX)) AS [SubVarietyDescription],
+  ps.[ProductSizeDescription], g.[GradeDescription], pol.[Price] AS [UnitPrice], ab.[AccountingBranchCode], pol.[Quantity],
+  u.[UnitOfMeasureCode], s.[GLCode], s.[GLDescription]
+FROM [dbo].[PurchaseOrderLine] pol
+  INNER JOIN [dbo].[PurchaseOrder] po ON po.[PurchaseOrderId] = pol.[PurchaseOrderId]
+  INNER JOIN [dbo].[InwardsReceipt] ir ON ir.[InwardsReceiptId] = po.[InwardsReceiptId]
+  LEFT JOIN [dbo].[Supplier] s ON s.[SupplierId] = ir.[SupplierId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = ir.[DestinationFacilityId]
+  LEFT JOIN [dbo].[AccountingBranch] ab ON ab.[AccountingBranchId] = f.[AccountingBranchId]
+  LEFT JOIN [dbo].[Product] p ON p.[ProductId] = pol.[ProductId]
+  LEFT JOIN [dbo].[Grade] g ON g.[GradeId] = p.[GradeId]
+  LEFT JOIN [dbo].[ProductSize] ps ON ps.[ProductSizeId] = p.[ProductSizeId]
+  LEFT JOIN [dbo].[UnitOfMeasure] u ON u.[UnitOfMeasureId] = pol.[UnitOfMeasureId]
+WHERE pol.[DeletedDate] = '20991231';
+GO
+CREATE VIEW [dbo].[vw_BcPurchaseOrderCostLines] AS
+SELECT posc.[PurchaseOrderId], f.[FacilityCode], CAST(NULL AS NVARCHAR(20)) AS [SubVarietyCode], posc.[PricePerUnit] AS [Rate],
+  posc.[Quantity], sct.[AccountingCode], sct.[AccountingDescription], sct.[SundryCostTypeCode], sct.[SundryCostTypeDescription],
+  ab.[AccountingBranchCode], CAST(NULL AS NVARCHAR(30)) AS [SupplierModuleCode], sct.[UnitOfMeasure]
+FROM [dbo].[PurchaseOrderSundryCost] posc
+  INNER JOIN [dbo].[PurchaseOrder] po ON po.[PurchaseOrderId] = posc.[PurchaseOrderId]
+  INNER JOIN [dbo].[SundryCostType] sct ON sct.[SundryCostTypeId] = posc.[SundryCostTypeId]
+  INNER JOIN [dbo].[InwardsReceipt] ir ON ir.[InwardsReceiptId] = po.[InwardsReceiptId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = ir.[DestinationFacilityId]
+  LEFT JOIN [dbo].[AccountingBranch] ab ON ab.[AccountingBranchId] = f.[AccountingBranchId]
+WHERE posc.[DeletedDate] = '20991231';
+GO

@@ -152,6 +152,38 @@ Public Class AccountingApiExportTests
     End Sub
 
     <Fact>
+    Public Sub BusinessCentralExportPostsAPurchaseOrderWithItsCostAsAPurchaseInvoiceAndMarksItExported()
+        Using ledger As New BusinessCentralStandIn.Server("http://127.0.0.1:0", "dorleza", "s3cret")
+            DorleZaExamples.Accounting.UseBusinessCentral(_sysArgs, ledger.Url, "dorleza", "s3cret", "Produce Co")
+            Dim orderId = DorleZaExamples.Accounting.MakePurchaseOrder(_sysArgs, "200005")
+            ' The accounting export's row of a purchase order: its id, of type 4.
+            Dim rows As New DataTable()
+            rows.Columns.Add("Id", GetType(Integer))
+            rows.Columns.Add("TypeId", GetType(Integer))
+            rows.Rows.Add(orderId, 4)
+
+            Dim result = New DorleZa.DataExport.BusinessCentralExport(_sysArgs).Export(rows)
+
+            Assert.True(result.Result = IMethodResult.MethodResultStatus.Successful, result.ErrorMessage)
+            Dim sent = ledger.Records("Produce Co", "integrationTransactions").Single()
+            Assert.Equal("Purchase Document", CStr(sent("type")))
+            Dim doc = Newtonsoft.Json.Linq.JObject.Parse(CStr(sent("payload")))
+            Assert.Equal({"Invoice", "PO PO200005", "GR200005", "PF200005", Today.ToString("yyyy-MM-dd")},
+                         {"documentType", "documentNumber", "buyFromVendorNumber", "locationCode", "documentDate"}.Select(Function(k) CStr(doc(k))).ToArray())
+            ' The product line (the grower has no GL code: the grower payment GL code), then the sundry cost at minus its rate.
+            Assert.Equal({"10000", "20000"}, doc("purchaseLines").Select(Function(l) CStr(l("lineNumber"))).ToArray())
+            Assert.Equal({"50000", "61000"}, doc("purchaseLines").Select(Function(l) CStr(l("number"))).ToArray())
+            Assert.Equal({" - Export - Count 36", "FRT200005 - Freight"}, doc("purchaseLines").Select(Function(l) CStr(l("description"))).ToArray())
+            Assert.Equal({"Kgs", "Bin"}, doc("purchaseLines").Select(Function(l) CStr(l("unitOfMeasureCode"))).ToArray())
+            Assert.Equal({3.2D, -15D}, doc("purchaseLines").Select(Function(l) CDec(l("directUnitCost"))).ToArray())
+            Assert.Equal({50D, 2D}, doc("purchaseLines").Select(Function(l) CDec(l("quantity"))).ToArray())
+            Dim order As New PurchaseOrder(_sysArgs)
+            Assert.Equal(IMethodResult.MethodResultStatus.Success, order.OpenRecord(orderId).Result)
+            Assert.True(order.Exported)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub BusinessCentralExportFailsAndMarksNothingWhenTheTokenIsRefused()
         Using ledger As New BusinessCentralStandIn.Server("http://127.0.0.1:0", "dorleza", "s3cret")
             DorleZaExamples.Accounting.UseBusinessCentral(_sysArgs, ledger.Url, "dorleza", "wrong", "Produce Co")

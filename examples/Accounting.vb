@@ -337,7 +337,7 @@ Public Module Accounting
     End Function
 
     ''' <summary>
-    ''' Grower GR{stamp}'s (no GL code of its own) purchase order PO{stamp} of today on a receipt from the grower into facility
+    ''' Grower GR{stamp}'s (no GL code of its own) purchase order PO{stamp} of today (exchange rate 1) on a receipt from the grower into facility
     ''' PF{stamp}: 50 of product PP{stamp} (grade Export, size Count 36, unit of measure Kgs, 1) at 3.20, and a sundry cost of
     ''' 2 FRT{stamp} (freight, account 61000, per Bin) at 15. Returns the purchase order's id.
     ''' </summary>
@@ -350,7 +350,7 @@ Public Module Accounting
         Dim receipt = PackingLine.Insert(sysArgs, "InwardsReceipt", "SupplierId", grower, "DestinationFacilityId", facility, "InwardsReceiptNumber", "R" & stamp,
             "InwardsReceiptTypeId", CInt(InwardsReceiptType.InwardsReceiptTypeIndex.FromSupplier))
         Dim order = PackingLine.Insert(sysArgs, "PurchaseOrder", "InwardsReceiptId", receipt, "PurchaseOrderNumber", "PO" & stamp, "InvoiceNumber", "PI" & stamp,
-            "InvoiceDate", Today.ToString("yyyyMMdd"))
+            "InvoiceDate", Today.ToString("yyyyMMdd"), "ExchangeRate", 1D)
         PackingLine.Insert(sysArgs, "PurchaseOrderLine", "PurchaseOrderId", order, "ProductId", product, "Quantity", 50D, "Price", 3.2D, "UnitOfMeasureId", 1)
         Dim freight = PackingLine.Insert(sysArgs, "SundryCostType", "SundryCostTypeCode", "FRT" & stamp, "SundryCostTypeDescription", "Freight",
             "AccountingCode", "61000", "UnitOfMeasure", "Bin")

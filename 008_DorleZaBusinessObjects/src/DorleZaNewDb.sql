@@ -6593,3 +6593,29 @@ FROM [dbo].[PurchaseOrderSundryCost] posc
   LEFT JOIN [dbo].[AccountingBranch] ab ON ab.[AccountingBranchId] = f.[AccountingBranchId]
 WHERE posc.[DeletedDate] = '20991231';
 GO
+-- issue 24, BusinessCentralExport's packaging consumption (010 BcPackagingConsumption): the packaging material transactions
+-- (one row per TransPackagingMaterialInventory with its header, type, material, facility, bin and the facility's accounting
+-- branch; PostingDate is the header's transaction date), and per packrun its planting's sub-variety and its facility's branch.
+CREATE VIEW [dbo].[vw_BcPackagingConsumptionLine] AS
+SELECT th.[TransHeaderId], th.[TransTypeId], tt.[TransTypeCode], th.[Reference], tpmi.[TransPackagingMaterialInventoryId],
+  tpmi.[PackagingMaterialId], pm.[PackagingMaterialCode], pm.[PackagingMaterialDescription], tpmi.[PackagingMaterialInventoryId],
+  tpmi.[FacilityId], f.[FacilityCode], f.[FacilityDescription], tpmi.[PackagingLocationId], pl.[PackagingLocationCode],
+  pl.[PackagingLocationDescription], tpmi.[AvailableStock], tpmi.[InUse], tpmi.[CurrentAvailableStock], tpmi.[CurrentInUseStock],
+  tpmi.[BatchNumber], tpmi.[Exported], ab.[AccountingBranchCode], pm.[CostPerItem], th.[TransactionDate] AS [PostingDate],
+  th.[TransactionDate]
+FROM [dbo].[TransPackagingMaterialInventory] tpmi
+  INNER JOIN [dbo].[TransHeader] th ON th.[TransHeaderId] = tpmi.[TransHeaderId]
+  LEFT JOIN [dbo].[TransType] tt ON tt.[TransTypeId] = th.[TransTypeId]
+  LEFT JOIN [dbo].[PackagingMaterial] pm ON pm.[PackagingMaterialId] = tpmi.[PackagingMaterialId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = tpmi.[FacilityId]
+  LEFT JOIN [dbo].[PackagingLocation] pl ON pl.[PackagingLocationId] = tpmi.[PackagingLocationId]
+  LEFT JOIN [dbo].[AccountingBranch] ab ON ab.[AccountingBranchId] = f.[AccountingBranchId];
+GO
+CREATE VIEW [dbo].[vw_BcPackagingConsumptionLineDimension] AS
+SELECT pr.[PackrunId], sv.[SubVarietyCode], ab.[AccountingBranchCode]
+FROM [dbo].[Packrun] pr
+  LEFT JOIN [dbo].[Planting] p ON p.[PlantingId] = pr.[PlantingId]
+  LEFT JOIN [dbo].[SubVariety] sv ON sv.[SubVarietyId] = p.[SubVarietyId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = pr.[FacilityId]
+  LEFT JOIN [dbo].[AccountingBranch] ab ON ab.[AccountingBranchId] = f.[AccountingBranchId];
+GO

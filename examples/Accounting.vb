@@ -112,6 +112,71 @@ Public Module Accounting
     End Function
 
     ''' <summary>
+    ''' bc-packaging-consumption url client-id secret company: a packaging material at a facility and a manual adjustment
+    ''' of it (a transaction header of type ManualAdjustment with its packaging material transaction, -5 in stock);
+    ''' BusinessCentralExport.ExportPackagingConsumption posts it to the stand-in as an item journal and marks it exported.
+    ''' </summary>
+    Public Function BusinessCentralPackagingConsumptionCommand(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        If args.Length < 4 Then
+            Console.Error.WriteLine("usage: bc-packaging-consumption url client-id secret company")
+            Return 2
+        End If
+        UseBusinessCentral(sysArgs, args(0), args(1), args(2), args(3))
+
+        Dim transactionId As Integer = MakePackagingAdjustment(sysArgs, DateTime.Now.ToString("HHmmss"))
+        Dim result As IMethodResult = New BusinessCentralExport(sysArgs).ExportPackagingConsumption(Today.AddDays(-1))
+        If result.Result <> IMethodResult.MethodResultStatus.Successful Then
+            Console.Error.WriteLine("export failed: " & result.ErrorMessage)
+            Return 1
+        End If
+        Dim transaction As New TransPackagingMaterialInventory(sysArgs)
+        Check(transaction.OpenRecord(transactionId))
+        Console.WriteLine("exported to {0}: packaging transaction {1} Exported={2}, last export {3}", args(0), transactionId, transaction.Exported,
+                          Registry.AppReg(sysArgs).PackagingMaterialLastExportDate)
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' A facility, a packaging material and a manual adjustment of -5 of it there: the header and the packaging material
+    ''' transaction rows that vw_BcPackagingConsumptionLine reads; returns the transaction's id.
+    ''' </summary>
+    Public Function MakePackagingAdjustment(ByVal sysArgs As ISystemArguments, ByVal stamp As String) As Integer
+        Dim facility = PackingLine.Insert(sysArgs, "Facility", "FacilityCode", "PS" & stamp, "FacilityDescription", "Packaging store")
+        Dim material = PackingLine.Insert(sysArgs, "PackagingMaterial", "PackagingMaterialCode", "CTN" & stamp, "PackagingMaterialDescription", "Export carton", "CostPerItem", 1.2D)
+        Dim header = PackingLine.Insert(sysArgs, "TransHeader", "AppUserId", 1, "ComputerName", Environment.MachineName,
+            "TransTypeId", CInt(TransType.TransTypeIndex.ManualAdjustment), "TransactionDate", DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss"))
+        Return PackingLine.Insert(sysArgs, "TransPackagingMaterialInventory", "TransHeaderId", header, "FacilityId", facility,
+            "PackagingMaterialId", material, "AvailableStock", -5D)
+    End Function
+
+    ''' <summary>
+    ''' bc-product-inventory url client-id secret company: one row of the table ExportProductInventory reads (a product group's
+    ''' stock value with its debit and credit GL codes, sub-variety and branch); posted to the stand-in as a recurring G/L
+    ''' journal, the last inventory export time is set.
+    ''' </summary>
+    Public Function BusinessCentralProductInventoryCommand(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        If args.Length < 4 Then
+            Console.Error.WriteLine("usage: bc-product-inventory url client-id secret company")
+            Return 2
+        End If
+        UseBusinessCentral(sysArgs, args(0), args(1), args(2), args(3))
+
+        Dim rows As New DataTable
+        For Each column In {"GLCode", "CreditGLCode", "ProductGroupDescription", "SubVarietyCode", "AccountingBranchCode"}
+            rows.Columns.Add(column, GetType(String))
+        Next
+        rows.Columns.Add("amount", GetType(Decimal))
+        rows.Rows.Add("13100", "13150", "Apples", "ROYGAL", "HB", 1250.5D)
+        Dim result As IMethodResult = New BusinessCentralExport(sysArgs).ExportProductInventory(rows)
+        If result.Result <> IMethodResult.MethodResultStatus.Successful Then
+            Console.Error.WriteLine("export failed: " & result.ErrorMessage)
+            Return 1
+        End If
+        Console.WriteLine("exported to {0}: {1} line(s), last inventory export {2}", args(0), rows.Rows.Count, Registry.AppReg(sysArgs).LatestBCInventoryExport)
+        Return 0
+    End Function
+
+    ''' <summary>
     ''' bc-import url client-id secret company: puts two payment terms (14 days; 20th of next month) and a customer
     ''' of posting group DOMESTIC on the Business Central stand-in, as its users would, then runs BCImport for
     ''' payment terms and customers (a customer data mapping for DOMESTIC made first) and shows the rows it wrote.

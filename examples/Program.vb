@@ -11,6 +11,8 @@ Public Module Program
     Private ReadOnly Commands As New Dictionary(Of String, Func(Of ISystemArguments, String(), Integer))(StringComparer.OrdinalIgnoreCase) From {
         {"myob-advance-export", AddressOf Accounting.MyobAdvanceExportCommand},
         {"bc-export", AddressOf Accounting.BusinessCentralExportCommand},
+        {"bc-packaging-consumption", AddressOf Accounting.BusinessCentralPackagingConsumptionCommand},
+        {"bc-product-inventory", AddressOf Accounting.BusinessCentralProductInventoryCommand},
         {"print-label", AddressOf PackingLine.PrintLabel},
         {"scale-weight", AddressOf PackingLine.ScaleWeight},
         {"payment", AddressOf Payments.Payment},

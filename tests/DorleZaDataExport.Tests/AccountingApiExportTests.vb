@@ -184,6 +184,52 @@ Public Class AccountingApiExportTests
     End Sub
 
     <Fact>
+    Public Sub BusinessCentralPackagingConsumptionPostsAManualAdjustmentAsAnItemJournalAndMarksItExported()
+        Using ledger As New BusinessCentralStandIn.Server("http://127.0.0.1:0", "dorleza", "s3cret")
+            DorleZaExamples.Accounting.UseBusinessCentral(_sysArgs, ledger.Url, "dorleza", "s3cret", "Produce Co")
+            Dim transactionId = DorleZaExamples.Accounting.MakePackagingAdjustment(_sysArgs, "200006")
+
+            Dim result = New DorleZa.DataExport.BusinessCentralExport(_sysArgs).ExportPackagingConsumption(Today.AddDays(-1))
+
+            Assert.True(result.Result = IMethodResult.MethodResultStatus.Successful, result.ErrorMessage)
+            Dim sent = ledger.Records("Produce Co", "integrationTransactions").Single()
+            Assert.Equal("Item Journal", CStr(sent("type")))
+            Dim line = Newtonsoft.Json.Linq.JObject.Parse(CStr(sent("payload")))("itemjournalLines").Single()
+            ' -5 in stock: a negative adjustment of 5 of the material at its facility, at its cost per item.
+            Assert.Equal({"CTN200006", "PS200006", "Negative Adjmt.", Today.ToString("yyyy-MM-dd")},
+                         {"itemNo", "locationCode", "entryType", "postingDate"}.Select(Function(k) CStr(line(k))).ToArray())
+            Assert.Equal({5D, 1.2D}, {CDec(line("quantity")), CDec(line("unitCost"))})
+            Dim transaction As New TransPackagingMaterialInventory(_sysArgs)
+            Assert.Equal(IMethodResult.MethodResultStatus.Success, transaction.OpenRecord(transactionId).Result)
+            Assert.True(transaction.Exported)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BusinessCentralProductInventoryPostsDebitAndCreditLinesAsARecurringJournal()
+        Using ledger As New BusinessCentralStandIn.Server("http://127.0.0.1:0", "dorleza", "s3cret")
+            DorleZaExamples.Accounting.UseBusinessCentral(_sysArgs, ledger.Url, "dorleza", "s3cret", "Produce Co")
+            Dim rows As New DataTable()
+            For Each column In {"GLCode", "CreditGLCode", "ProductGroupDescription", "SubVarietyCode", "AccountingBranchCode"}
+                rows.Columns.Add(column, GetType(String))
+            Next
+            rows.Columns.Add("amount", GetType(Decimal))
+            rows.Rows.Add("13100", "13150", "Apples", "ROYGAL", "HB", 1250.5D)
+
+            Dim result = New DorleZa.DataExport.BusinessCentralExport(_sysArgs).ExportProductInventory(rows)
+
+            Assert.True(result.Result = IMethodResult.MethodResultStatus.Successful, result.ErrorMessage)
+            Dim sent = ledger.Records("Produce Co", "integrationTransactions").Single()
+            Assert.Equal("Rec G/L Journal", CStr(sent("type")))
+            Dim lines = Newtonsoft.Json.Linq.JObject.Parse(CStr(sent("payload")))("journalLines")
+            Assert.Equal({"10000", "20000"}, lines.Select(Function(l) CStr(l("lineNumber"))).ToArray())
+            Assert.Equal({"13100", "13150"}, lines.Select(Function(l) CStr(l("accountNumber"))).ToArray())
+            Assert.Equal({1250.5D, -1250.5D}, lines.Select(Function(l) CDec(l("amount"))).ToArray())
+            Assert.Equal(Today, Registry.AppReg(_sysArgs).LatestBCInventoryExport.Date)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub BusinessCentralExportFailsAndMarksNothingWhenTheTokenIsRefused()
         Using ledger As New BusinessCentralStandIn.Server("http://127.0.0.1:0", "dorleza", "s3cret")
             DorleZaExamples.Accounting.UseBusinessCentral(_sysArgs, ledger.Url, "dorleza", "wrong", "Produce Co")

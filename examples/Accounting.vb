@@ -137,16 +137,17 @@ Public Module Accounting
     End Function
 
     ''' <summary>
-    ''' A facility, a packaging material and a manual adjustment of -5 of it there: the header and the packaging material
-    ''' transaction rows that vw_BcPackagingConsumptionLine reads; returns the transaction's id.
+    ''' A facility, a packaging material with its inventory there (95 left) and a manual adjustment of -5 of it: the header
+    ''' and the packaging material transaction rows that vw_BcPackagingConsumptionLine reads; returns the transaction's id.
     ''' </summary>
     Public Function MakePackagingAdjustment(ByVal sysArgs As ISystemArguments, ByVal stamp As String) As Integer
         Dim facility = PackingLine.Insert(sysArgs, "Facility", "FacilityCode", "PS" & stamp, "FacilityDescription", "Packaging store")
         Dim material = PackingLine.Insert(sysArgs, "PackagingMaterial", "PackagingMaterialCode", "CTN" & stamp, "PackagingMaterialDescription", "Export carton", "CostPerItem", 1.2D)
         Dim header = PackingLine.Insert(sysArgs, "TransHeader", "AppUserId", 1, "ComputerName", Environment.MachineName,
             "TransTypeId", CInt(TransType.TransTypeIndex.ManualAdjustment), "TransactionDate", DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss"))
-        Return PackingLine.Insert(sysArgs, "TransPackagingMaterialInventory", "TransHeaderId", header, "FacilityId", facility,
-            "PackagingMaterialId", material, "AvailableStock", -5D)
+        Dim inventory = PackingLine.Insert(sysArgs, "PackagingMaterialInventory", "FacilityId", facility, "PackagingMaterialId", material, "AvailableStock", 95D)
+        Return PackingLine.Insert(sysArgs, "TransPackagingMaterialInventory", "TransHeaderId", header, "PackagingMaterialInventoryId", inventory,
+            "FacilityId", facility, "PackagingMaterialId", material, "AvailableStock", -5D, "CurrentAvailableStock", 95D)
     End Function
 
     ''' <summary>

@@ -216,7 +216,16 @@ Public Class AccountingApiExportTests
             rows.Columns.Add("amount", GetType(Decimal))
             rows.Rows.Add("13100", "13150", "Apples", "ROYGAL", "HB", 1250.5D)
 
-            Dim result = New DorleZa.DataExport.BusinessCentralExport(_sysArgs).ExportProductInventory(rows)
+            ' In an en-NZ user's culture (TranslationUtil sets the thread's): the job writes its export time as the culture's
+            ' date text, which the registry reads back as d/M/yyyy h:mm:ss tt.
+            Dim result As IMethodResult
+            Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-NZ")
+            Try
+                result = New DorleZa.DataExport.BusinessCentralExport(_sysArgs).ExportProductInventory(rows)
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = culture
+            End Try
 
             Assert.True(result.Result = IMethodResult.MethodResultStatus.Successful, result.ErrorMessage)
             Dim sent = ledger.Records("Produce Co", "integrationTransactions").Single()

@@ -1094,12 +1094,14 @@ Partial Public Class CoreApplication
     Public ReadOnly Property ObjectWalker() As IObjectWalker Implements ISeltaRenApplication.ObjectWalker
         Get
             If _objectWalker Is Nothing Then
-                _objectWalker = New ObjectWalker
+                Dim walker As IObjectWalker = New ObjectWalker
                 ' A walker built while mSysArgs is Nothing is cached without Init and is not
-                ' initialised later.
+                ' initialised later. It is cached once initialised, so that another thread
+                ' never takes it before its translator is set.
                 If Not CObj(mSysArgs) Is Nothing Then
-                    _objectWalker.Init(mSysArgs)
+                    walker.Init(mSysArgs)
                 End If
+                _objectWalker = walker
             End If
             Return _objectWalker
         End Get

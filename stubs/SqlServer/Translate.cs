@@ -328,11 +328,11 @@ namespace SqlServerStandIn
                     L.RemoveAt(i);
                     i--;
                 }
-                else if (t.Kids.Count > 0 && t.Kids[0].Is("SELECT") && MaxOfValues(t.Kids) != null) L[i] = new Tok(K.Raw, "(" + MaxOfValues(t.Kids) + ")");
                 else
                 {
-                    bool stringy;
-                    string inner = Tr(t.Kids, out stringy);
+                    bool stringy = false;
+                    string inner = t.Kids.Count > 0 && t.Kids[0].Is("SELECT") ? MaxOfValues(t.Kids) : null;
+                    if (inner == null) inner = Tr(t.Kids, out stringy);
                     L[i] = new Tok(K.Raw, "(" + inner + ")") { Stringy = stringy };
                 }
             }

@@ -250,6 +250,10 @@ Public Class DorleZaConstants
     ''' whose handler records a result other than NotProcessed; PackDowngrade (Pack.ReworkPacks for a pallet's bulk downgrade
     ''' or waste) is the PackRework that rewrites the packs' product and dates. UnPalletisePack (Pallet.UnPalletisePack(s),
     ''' packs taken off their pallet) is the PalletUnPalletise for which the bulk palletise handler clears the pack's pallet.
+    ''' MoveStock (Pallet.CreateAndDespatchPartPallet, a market store sale's packs moved onto a new pallet that is despatched)
+    ''' and DespatchRollUpPallet, which Pallet.CreateAndDespatchRollUpPallet reads as TrolleyDespatch (whole pallets of such a
+    ''' sale despatched), are the RollupPallet that Process sends to Process_PalletDespatch, which despatches the pallet and
+    ''' rolls it up, and whose packs it despatches onto their trans pack's pallet as an OutstoreUnallocateDespatch.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -342,7 +346,7 @@ Public Class DorleZaConstants
         DESPATCHPALLETCASUAL = 182
         DESPATCHPALLETTRAY = 183
         DespatchReinstate = 184
-        DespatchRollUpPallet = 185
+        DespatchRollUpPallet = RollupPallet
         DespatchUnAllocatePartPallet = 186
         DespatchUnPallet = 187
         DismantlePalletPartReturn = 188
@@ -378,7 +382,7 @@ Public Class DorleZaConstants
         MovePacks = 216
         MovePacksOnScreen = 217
         MovePackToPallet = 218
-        MoveStock = 219
+        MoveStock = RollupPallet
         MoveVariations = 220
         NewBin = 221
         NewCreditNote = 222
@@ -391,7 +395,7 @@ Public Class DorleZaConstants
         NewSupplyPackaging = 229
         NotSpecified = 230
         OutstoreSold = 231
-        OutstoreUnallocateDespatch = 232
+        OutstoreUnallocateDespatch = RollupPallet
         PackaAdjust = 233
         PackaAdjustPlanting = 234
         PackAdd = 235
@@ -563,7 +567,7 @@ Public Class DorleZaConstants
         Transfer = 383
         TransferToNewPallet = 384
         TransferToPack = 385
-        TrolleyDespatch = 386
+        TrolleyDespatch = RollupPallet
         TrolleyDespatchReversal = 387
         TruckLoadCreation = 388
         TruckLoadDeletion = 389

@@ -242,7 +242,7 @@ Partial Public Class TransactionManager
                     If Not Process_PackDelete(processObjects, errMsg) Then Throw New ArgumentException(errMsg)
                 Case TransTypeIndex.ReturnPack
                     If Not Process_PackReturn(processObjects, errMsg) Then Throw New ArgumentException(errMsg)
-                Case TransTypeIndex.DespatchPallet
+                Case TransTypeIndex.DespatchPallet, TransTypeIndex.RollupPallet
                     If Not Process_PalletDespatch(processObjects, errMsg) Then Throw New ArgumentException(errMsg)
                 Case TransTypeIndex.DeletePallet
                     If Not Process_PalletDelete(processObjects, errMsg) Then Throw New ArgumentException(errMsg)

@@ -268,8 +268,12 @@ Public Class ServiceJobsTests
         Dim moduleId = _f.Insert("SupplierModule", "SupplierId, SupplierModuleCode, SupplierModuleDescription", supplierId, "SM5", "Block Five")
         Dim plantingId = _f.Insert("Planting", "SupplierModuleId, PlantingCode", moduleId, "PL5")
         Dim palletId As Integer
-        NewPalletOfPacks(productId, 1, palletId)
-        _f.Sql("UPDATE dbo.Pack SET PlantingID = @p0, PackedOrderLineID = @p1 WHERE PalletID = @p2", plantingId, orderLineId, palletId)
+        NewPalletOfPacks(productId, 2, palletId)
+        Dim batchId = _f.Insert("Batch", "BatchCode, PlantingId", "B5", plantingId)
+        ' Boxes of five units, packed to a line priced as the counter sells them.
+        _f.Sql("UPDATE dbo.Product SET OrderUnitTypeID = @p0 WHERE ProductId = @p1", CInt(OrderUnitType.OrderUnitTypeIndex.Box), productId)
+        Dim packedLineId = _f.Insert("OrderLine", "LineNumber, ProductID, PricePerUnit", 1, productId, 5.25)
+        _f.Sql("UPDATE dbo.Pack SET PlantingID = @p0, PackedOrderLineID = @p1, BatchId = @p2 WHERE PalletID = @p3", plantingId, packedLineId, batchId, palletId)
 
         ' The tablet asks for one unit of the grower's product packed tomorrow, at a price of its own.
         Dim products As New DataTable("Products")
@@ -282,6 +286,8 @@ Public Class ServiceJobsTests
         products.Columns.Add("OrderLineID", GetType(Integer))
         products.Columns.Add("ProductDescription", GetType(String))
         products.Rows.Add(productId, supplierId, Today.AddDays(1), 1D, 5.25D, 5.25D, orderLineId, "Product D5")
+        ' And a unit of the boxes packed today, in store.
+        products.Rows.Add(productId, supplierId, Today, 1D, 5.25D, 5.25D, orderLineId, "Product D5")
         Dim errMsg As String = ""
         Dim unavailable As String() = Nothing
         Dim answer As Byte() = _service.DespatchProducts(orderId, Util.GetCompressedDataTableBytes(products), errMsg, unavailable)
@@ -289,7 +295,12 @@ Public Class ServiceJobsTests
         Assert.Equal(productId, CInt(Util.GetDataTableFromCompressedBytes(answer).Rows(0)("ProductId")))
         Assert.Equal($"There is currently no Product D5 in store for supplier S5 and pack date {Today.AddDays(1):dd/MM/yyyy}.", unavailable.Single())
         Assert.Equal(5.25D, CDec(_f.Sql("SELECT PricePerUnit FROM dbo.OrderLine WHERE OrderLineID = @p0", orderLineId)))
-        Assert.Equal(0, CInt(_f.Sql("SELECT COUNT(*) FROM dbo.DespatchPack WHERE DespatchId = @p0", despatchId)))
+        ' The unit is split off a box onto a new pallet, which is despatched; the box keeps the other four.
+        Dim newPalletId As Integer = CInt(_f.Sql("SELECT PalletId FROM dbo.DespatchPack WHERE DespatchId = @p0", despatchId))
+        Assert.Equal(palletId, CInt(_f.Sql("SELECT SourcePalletId FROM dbo.Pallet WHERE PalletId = @p0", newPalletId)))
+        Assert.Equal(newPalletId, CInt(_f.Sql("SELECT PalletId FROM dbo.DespatchPallet WHERE DespatchId = @p0", despatchId)))
+        Assert.Equal(1D, CDec(_f.Sql("SELECT SUM(Weight) FROM dbo.Pack WHERE PalletID = @p0", newPalletId)))
+        Assert.Equal(9D, CDec(_f.Sql("SELECT SUM(Weight) FROM dbo.Pack WHERE PalletID = @p0", palletId)))
     End Sub
 
     <Fact>

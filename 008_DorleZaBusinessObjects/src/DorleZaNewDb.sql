@@ -6619,3 +6619,10 @@ FROM [dbo].[Packrun] pr
   LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = pr.[FacilityId]
   LEFT JOIN [dbo].[AccountingBranch] ab ON ab.[AccountingBranchId] = f.[AccountingBranchId];
 GO
+-- #19 GetSubPackDetails (the data service's pack enquiry): a pack's sub-products, their product and quantity.
+CREATE VIEW [dbo].[vw_PackEnquirySubPacks] AS
+SELECT ps.[PackId] AS [PackID], p.[ProductCode], p.[ProductDescription], ps.[Quantity]
+FROM [dbo].[PackToSubProduct] ps
+  INNER JOIN [dbo].[Product] p ON p.[ProductId] = ps.[ProductId]
+WHERE ps.[DeletedDate] > GETDATE();
+GO

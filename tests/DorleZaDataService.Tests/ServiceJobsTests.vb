@@ -67,6 +67,37 @@ Public Class ServiceJobsTests
         Assert.Contains("Unable to open pallet record", ex.Message)
     End Sub
 
+    <Fact>
+    Public Sub APackEnquiryShowsThePackAndItsSubProducts()
+        ' A product with each of its descriptions, packed on a packrun's job from a grower's planting.
+        Dim produceId = _f.Insert("Produce", "ProduceCode, ProduceDescription", "PE", "Kiwifruit")
+        Dim productId = _f.Insert("Product", "ProductCode, ProductDescription, ProduceId, VarietyId, GradeId, HandlingUnitId, PackTypeId, ProductSizeId, ProductColourId, BrandID",
+                                  "PE1", "Green tray", produceId, _f.Insert("Variety", "VarietyCode, VarietyDescription", "HW", "Hayward"),
+                                  _f.Insert("Grade", "GradeCode, GradeDescription", "C1", "Class 1"), _f.Insert("HandlingUnit", "HandlingUnitCode, HandlingUnitDescription", "TR", "Tray"),
+                                  _f.Insert("PackType", "PackTypeCode, PackTypeDescription", "SL", "Single layer"), _f.Insert("ProductSize", "ProductSizeCode, ProductSizeDescription", "33", "Count 33"),
+                                  _f.Insert("ProductColour", "ProductColourCode, ProductColourDescription", "GR", "Green"), _f.Insert("Brand", "BrandCode, BrandDescription", "BR", "House brand"))
+        Dim supplierId = _f.Insert("Supplier", "SupplierCode, SupplierDescription", "SE", "Grower E")
+        Dim plantingId = _f.Insert("Planting", "SupplierModuleId, PlantingCode", _f.Insert("SupplierModule", "SupplierId, SupplierModuleCode, SupplierModuleDescription", supplierId, "SME", "Block E"), "PLE")
+        Dim packJobId = _f.Insert("PackJob", "PackrunID, ProductID, LabelTypeID", _f.Insert("Packrun", "PackrunCode, FacilityId", "PR-E", _f.FacilityId()), productId,
+                                  _f.Insert("LabelType", "LabelTypeDescription", "Tray label"))
+        Dim palletId As Integer
+        Dim packNumber As String = NewPalletOfPacks(productId, 1, palletId) & "01"
+        _f.Sql("UPDATE dbo.Pack SET PackJobID = @p0, PlantingID = @p1, ReasonForLossID = @p2, FieldPackQualityId = @p3 WHERE PalletID = @p4", packJobId, plantingId,
+               _f.Insert("ReasonForLoss", "ReasonForLossCode, ReasonForLossDescription", "NONE", "None"), _f.Insert("FieldPackQuality", "FieldPackQualityCode, FieldPackQualityDescription", "OK", "Sound"), palletId)
+        Dim packId As Integer = CInt(_f.Sql("SELECT PackID FROM dbo.Pack WHERE PackNumber = @p0", packNumber))
+        _f.Sql("INSERT INTO dbo.PackToSubProduct (PackToSubProductId, PackId, ProductId, Quantity) VALUES (@p0, @p0, @p1, 3)", packId, productId)
+
+        Dim allow As Boolean = True
+        Dim detail As DataRow = _service.GetPackDetail(packNumber, allow).Rows.Cast(Of DataRow).Single()
+        Assert.Equal("PE1 - Green tray/PR-E/Class 1/Grower E/Sound", String.Join("/", detail("Product"), detail("Packrun"), detail("Grade"), detail("Supplier"), detail("FieldPackQualityDescription")))
+        Dim subPack As DataRow = _service.GetSubPackDetails(packNumber).Rows.Cast(Of DataRow).Single()
+        Assert.Equal("PE1", subPack("ProductCode"))
+        Assert.Equal(3D, CDec(subPack("Quantity")))
+
+        Dim ex = Assert.ThrowsAny(Of ServiceModel.FaultException)(Sub() _service.GetSubPackDetails("999999999"))
+        Assert.Contains("Unable to open pack record", ex.Message)
+    End Sub
+
 #End Region
 
 #Region "Coolstore locations"
@@ -324,6 +355,29 @@ Public Class ServiceJobsTests
 
         Assert.False(_service.DespatchLocatedPallets(despatchId, areaId, "R", "1", False, New List(Of String) From {first}, errMsg, True, "tablet"))
         Assert.Contains("already despatched", errMsg)
+    End Sub
+
+    <Fact>
+    Public Sub APackOfAPartAllocatedPalletIsMovedOntoAPalletOfItsOwnForTheDespatch()
+        Dim productId As Integer
+        Dim despatchId As Integer = NewDespatch("D7", productId)
+        Dim supplierId = _f.Insert("Supplier", "SupplierCode, SupplierDescription", "S7", "Grower Seven")
+        Dim plantingId = _f.Insert("Planting", "SupplierModuleId, PlantingCode", _f.Insert("SupplierModule", "SupplierId, SupplierModuleCode, SupplierModuleDescription", supplierId, "SM7", "Block Seven"), "PL7")
+        Dim palletId As Integer
+        Dim number As String = NewPalletOfPacks(productId, 2, palletId)
+        _f.Sql("UPDATE dbo.Pack SET PlantingID = @p0 WHERE PalletID = @p1", plantingId, palletId)
+        ' One of the pallet's packs of the grower is allocated to the despatch.
+        _f.Insert("DespatchAllocatePartPallet", "DespatchID, PalletId, ProductId, SupplierId, Quantity", despatchId, palletId, productId, supplierId, 1)
+
+        Assert.Equal("", _service.PartAllocatePack(despatchId, number & "01", ""))
+        Dim newPalletId As Integer = CInt(_f.Sql("SELECT PalletID FROM dbo.Pack WHERE PackNumber = @p0", number & "01"))
+        Assert.Equal(palletId, CInt(_f.Sql("SELECT SourcePalletId FROM dbo.Pallet WHERE PalletId = @p0", newPalletId)))
+        Assert.Equal(palletId, CInt(_f.Sql("SELECT PalletID FROM dbo.Pack WHERE PackNumber = @p0", number & "02")))
+
+        ' A pack of a pallet the despatch does not allocate stays where it is.
+        Dim otherId As Integer
+        Dim other As String = NewPalletOfPacks(productId, 1, otherId)
+        Assert.Equal($"Pallet {other} is not allocated to this despatch.", _service.PartAllocatePack(despatchId, other & "01", ""))
     End Sub
 
     ''' <summary>

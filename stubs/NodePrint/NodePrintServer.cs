@@ -1,9 +1,9 @@
 // Stand-in for the cloud print service that 019's NodePrintWorker calls (016's tax invoices, truck load reports and
 // labels go to cloud printers through it; 021's NodePrintSettingsControl manages the site's key). Written from that
 // client. Every request signs in with basic authentication, an API key as user name (the password is empty):
-//   POST printjobs                   with any key kept here, else 401; {printerId, title, contentType: "pdf_base64",
-//                                    content, source}: without a printerId or content (or content that is no base64)
-//                                    400; otherwise the PDF is written to the data folder as <jobId>-printer<printerId>.pdf
+//   POST printjobs                   with the master key or a key made below, else 401; {printerId, title, contentType:
+//                                    "pdf_base64", content, source}: without a printerId or base64 content (or of another
+//                                    contentType) 400; otherwise the PDF is written to the data folder as <jobId>-printer<printerId>.pdf
 //                                    and the answer is the new job id (a JSON number);
 //   GET  account/apikey/{description}  with the master key, else 401, for the child account that the header
 //                                    X-Child-Account-By-Email names (400 without it): that account's key of that

@@ -1,4 +1,3 @@
-Imports System.Data.SqlClient
 Imports DorleZa.BusinessObjects
 Imports NodePrintStandIn
 Imports Torvovia.Core
@@ -68,17 +67,7 @@ Partial Public Class HostedServiceTests
 
     ''' <summary>Inserts a row into the service's catalog and answers its identity.</summary>
     Private Function InsertRow(table As String, columns As String, ParamArray values() As Object) As Integer
-        Using cn As New SqlConnection($"Data Source=127.0.0.1,1433;Initial Catalog={_host.Catalog};User ID=sa;Password=sa;Pooling=false")
-            cn.Open()
-            Dim names = String.Join(", ", Enumerable.Range(0, values.Length).Select(Function(i) "@p" & i))
-            Using cmd As New SqlCommand($"INSERT INTO [dbo].[{table}] ({columns}) VALUES ({names}); SELECT CAST(SCOPE_IDENTITY() AS INT)", cn)
-                For i As Integer = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                Dim id As Object = cmd.ExecuteScalar()
-                Return If(id Is Nothing OrElse IsDBNull(id), 0, CInt(id))
-            End Using
-        End Using
+        Return ServiceJobsFixture.InsertOn($"Data Source=127.0.0.1,1433;Initial Catalog={_host.Catalog};User ID=sa;Password=sa", table, columns, values)
     End Function
 
 End Class

@@ -66,7 +66,12 @@ Public Class ServiceJobsFixture
     ''' connection, outside the pool that the business objects here use.
     ''' </summary>
     Public Function Sql(text As String, ParamArray values() As Object) As Object
-        Using cn As New SqlConnection(ConnectionString & ";Pooling=false")
+        Return SqlOn(ConnectionString, text, values)
+    End Function
+
+    ''' <summary>Sql on the catalog of another connection string (another hosted service's).</summary>
+    Public Shared Function SqlOn(connectionString As String, text As String, ParamArray values() As Object) As Object
+        Using cn As New SqlConnection(connectionString & ";Pooling=false")
             cn.Open()
             Using cmd As New SqlCommand(text, cn)
                 For i As Integer = 0 To values.Length - 1
@@ -79,8 +84,13 @@ Public Class ServiceJobsFixture
 
     ''' <summary>Inserts a row and answers its identity (0 where the table has none).</summary>
     Public Function Insert(table As String, columns As String, ParamArray values() As Object) As Integer
+        Return InsertOn(ConnectionString, table, columns, values)
+    End Function
+
+    ''' <summary>Insert on the catalog of another connection string.</summary>
+    Public Shared Function InsertOn(connectionString As String, table As String, columns As String, ParamArray values() As Object) As Integer
         Dim names = String.Join(", ", Enumerable.Range(0, values.Length).Select(Function(i) "@p" & i))
-        Dim id As Object = Sql($"INSERT INTO [dbo].[{table}] ({columns}) VALUES ({names}); SELECT CAST(SCOPE_IDENTITY() AS INT)", values)
+        Dim id As Object = SqlOn(connectionString, $"INSERT INTO [dbo].[{table}] ({columns}) VALUES ({names}); SELECT CAST(SCOPE_IDENTITY() AS INT)", values)
         Return If(id Is Nothing OrElse IsDBNull(id), 0, CInt(id))
     End Function
 

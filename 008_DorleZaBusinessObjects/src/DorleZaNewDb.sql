@@ -6190,6 +6190,21 @@ GROUP BY Pallet.PalletId, Pallet.PalletNumber, Pallet.FacilityId, Pallet.PalletT
   CAST(Pack.PackedOnDate AS DATE), HandlingUnit.CountUnitsAtPalletLevel, Pack.ProductID, SupplierModule.SupplierId, Product.Weight,
   Product.OrderUnitTypeID;
 GO
+-- #19 DespatchProducts' return (Pallet.GetInventoryForUndespatch): the packs on a despatch, one row a despatched pack, with the
+-- pallet it went on and the order line it went to; its product, pack day and grower as in the sale views above.
+CREATE VIEW [dbo].[vw_PalletListForUndespatchMarketStore] AS
+SELECT DespatchPack.PalletId, Pallet.PalletNumber, DespatchPack.PackId AS PackID, CAST(Pack.PackedOnDate AS DATE) AS PackedDate,
+  Pack.ProductID AS ProductId, SupplierModule.SupplierId, Product.OrderUnitTypeID, DespatchPack.DespatchId, Pack.PackNumber,
+  ISNULL(HandlingUnit.CountUnitsAtPalletLevel, 0) AS CountUnitsAtPalletLevel, DespatchPack.DispatchedOrderLineId
+FROM [dbo].[DespatchPack]
+  INNER JOIN [dbo].[Pack] ON DespatchPack.PackId = Pack.PackID
+  INNER JOIN [dbo].[Pallet] ON DespatchPack.PalletId = Pallet.PalletId
+  INNER JOIN [dbo].[Product] ON Pack.ProductID = Product.ProductId
+  LEFT JOIN [dbo].[HandlingUnit] ON Product.HandlingUnitId = HandlingUnit.HandlingUnitId
+  LEFT JOIN [dbo].[Planting] ON Pack.PlantingID = Planting.PlantingId
+  LEFT JOIN [dbo].[SupplierModule] ON Planting.SupplierModuleId = SupplierModule.SupplierModuleId
+WHERE DespatchPack.DeletedDate > GETDATE();
+GO
 -- #19 PrintOrderTaxInvoice (format 1: ReportHelper.CreateSalesInvoiceReport reads an exported despatch, as FinaliseOrder leaves
 -- it, through ReportDataFactory.GetDespatchSalesInvoiceDataSource): one row a sales invoice line of a despatch, with its
 -- invoice, order line, product, despatch, order, customer, delivery address, source facility and trader; the despatch's

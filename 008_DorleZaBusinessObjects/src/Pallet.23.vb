@@ -227,7 +227,7 @@ Partial Public Class Pallet
 			Dim packDate = CDate(line("PackDate"))
 			Dim orderLineID = line.NzInt("OrderLineID")
 			'Find out if there are any pallets with the right supplier, product, packdate that were despatched whole
-			Dim despPallets = inventoryData.AsEnumerable.Where(Function(p) p.NzInt("SupplierId") = supplierId AndAlso p.NzInt("ProductId") = productId AndAlso CDate(p("PackDate")) = packDate AndAlso p.NzInt("OrderLineID") = orderLineID)
+			Dim despPallets = inventoryData.AsEnumerable.Where(Function(p) p.NzInt("SupplierId") = supplierId AndAlso p.NzInt("ProductId") = productId AndAlso CDate(p("PackedDate")) = packDate AndAlso p.NzInt("DispatchedOrderLineId") = orderLineID)
 			' CopyToDataTable throws when no despatched pallet matches the line.
 			Dim orderedPallets = (From dr In despPallets Order By dr.NzDec("Units") Descending).CopyToDataTable
 			' Abs makes the count positive, whatever the sign of UnitQuantity.

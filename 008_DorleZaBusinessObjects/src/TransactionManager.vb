@@ -233,7 +233,7 @@ Partial Public Class TransactionManager
                     Else
                         If Not Process_PalletDespatch(processObjects, errMsg) Then Throw New ArgumentException(errMsg)
                     End If
-                Case TransTypeIndex.CompleteDespatchPack
+                Case TransTypeIndex.CompleteDespatchPack, TransTypeIndex.UndespatchPartPallet
                     If Not Process_PackDespatch(processObjects, errMsg) Then Throw New ArgumentException(errMsg)
                 Case TransTypeIndex.PackRegrade,
                 TransTypeIndex.PackRework

@@ -289,7 +289,7 @@ Public Class ServiceJobsTests
     End Sub
 
     <Fact>
-    Public Sub TheCounterReportsProductsNotInStoreAndPricesTheirLines()
+    Public Sub TheCounterReportsProductsNotInStorePricesTheirLinesAndTakesProductsBack()
         Dim productId As Integer
         Dim despatchId As Integer = NewDespatch("D5", productId)
         Dim orderId As Integer = CInt(_f.Sql("SELECT OrderID FROM dbo.Despatch WHERE DespatchID = @p0", despatchId))
@@ -332,6 +332,25 @@ Public Class ServiceJobsTests
         Assert.Equal(newPalletId, CInt(_f.Sql("SELECT PalletId FROM dbo.DespatchPallet WHERE DespatchId = @p0", despatchId)))
         Assert.Equal(1D, CDec(_f.Sql("SELECT SUM(Weight) FROM dbo.Pack WHERE PalletID = @p0", newPalletId)))
         Assert.Equal(9D, CDec(_f.Sql("SELECT SUM(Weight) FROM dbo.Pack WHERE PalletID = @p0", palletId)))
+
+        ' A unit given back, of a pack reinstated from the box's pallet: a sale's despatched packs are still in store,
+        ' which the return refuses.
+        Dim reinstateId = _f.Insert("TransHeader", "TransTypeId, TransactionDate", CInt(DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.ReinstatePack), Now)
+        Dim unitPackId As Integer = CInt(_f.Sql("SELECT PackID FROM dbo.Pack WHERE PalletID = @p0", newPalletId))
+        _f.Insert("TransPack", "TransHeaderID, PackID, PackNumber, PalletID", reinstateId, unitPackId,
+                  _f.Sql("SELECT PackNumber FROM dbo.Pack WHERE PackID = @p0", unitPackId), palletId)
+        products.Rows.Clear()
+        products.Rows.Add(productId, supplierId, Today, -1D, 5.25D, -5.25D, orderLineId, "Product D5")
+        Assert.Null(_service.DespatchProducts(orderId, Util.GetCompressedDataTableBytes(products), errMsg, unavailable))
+        Assert.Contains("must already be despatched to amend the record", errMsg)
+        ' A transfer takes it back: off the despatch, in store at the despatch's facility.
+        _f.Sql("UPDATE dbo.[Order] SET OrderTypeID = @p0 WHERE OrderID = @p1", CInt(OrderType.OrderTypeIndex.Transfer), orderId)
+        Assert.True(_service.DespatchProducts(orderId, Util.GetCompressedDataTableBytes(products), errMsg, unavailable) IsNot Nothing, errMsg)
+        Assert.Equal(0, CInt(_f.Sql("SELECT COUNT(*) FROM dbo.DespatchPack WHERE DespatchId = @p0", despatchId)))
+        Assert.Equal(0, CInt(_f.Sql("SELECT COUNT(*) FROM dbo.DespatchPallet WHERE DespatchId = @p0", despatchId)))
+        ' The pack is in store again, on a new pallet at the despatch's facility.
+        Assert.Equal($"{CInt(PackStatus.PackStatusIndex.Instore)}/{_f.FacilityId()}/{_f.FacilityId()}", CStr(_f.Sql(
+            "SELECT CONCAT(pk.PackStatusID, '/', pk.FacilityId, '/', pa.FacilityId) FROM dbo.Pack pk JOIN dbo.Pallet pa ON pa.PalletId = pk.PalletID WHERE pk.PackID = @p0 AND pa.PalletId NOT IN (@p1, @p2)", unitPackId, palletId, newPalletId)))
     End Sub
 
     <Fact>

@@ -254,6 +254,8 @@ Public Class DorleZaConstants
     ''' and DespatchRollUpPallet, which Pallet.CreateAndDespatchRollUpPallet reads as TrolleyDespatch (whole pallets of such a
     ''' sale despatched), are the RollupPallet that Process sends to Process_PalletDespatch, which despatches the pallet and
     ''' rolls it up, and whose packs it despatches onto their trans pack's pallet as an OutstoreUnallocateDespatch.
+    ''' UndespatchRollUpPallet, which CreateAndDespatchRollUpPallet reads as TrolleyDespatchReversal (such pallets taken back), is
+    ''' the UndespatchPallet that undespatches them and their packs in the same handler.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -568,7 +570,7 @@ Public Class DorleZaConstants
         TransferToNewPallet = 384
         TransferToPack = 385
         TrolleyDespatch = RollupPallet
-        TrolleyDespatchReversal = 387
+        TrolleyDespatchReversal = UndespatchPallet
         TruckLoadCreation = 388
         TruckLoadDeletion = 389
         TT17_CreateBin = 17
@@ -580,7 +582,7 @@ Public Class DorleZaConstants
         UnallocateStock = 392
         UndespatchPallet = PalletDespatchPallet
         UndespatchPartPallet = 394
-        UndespatchRollUpPallet = 395
+        UndespatchRollUpPallet = TrolleyDespatchReversal
         UnLoadTruck = 396
         Unpack = 397
         UnpackReversal = 398

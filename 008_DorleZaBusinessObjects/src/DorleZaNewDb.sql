@@ -6156,7 +6156,8 @@ GO
 -- and vw_RolledUpPalletListForMarketStoreSale with the same columns and merges them): the packs of each pallet, one row a pallet,
 -- product, grower (the pack's planting's supplier) and pack day, with their count (Units) and weight; the product's weight and
 -- order unit, its handling unit's CountUnitsAtPalletLevel. The rolled-up view holds the pallets whose handling unit counts its
--- units at pallet level, the other the rest, so that the merge lists each pallet once.
+-- units at pallet level, the other the rest, so that the merge lists each pallet once. Both read CountUnitsAtPalletLevel through
+-- ISNULL, so that the merged columns have one type.
 CREATE VIEW [dbo].[vw_PalletListForMarketStoreSale] AS
 SELECT Pallet.PalletId, Pallet.PalletNumber, Pallet.FacilityId, Pallet.PalletTypeId AS PalletTypeID, PalletType.PalletTypeDescription AS [Pallet Type],
   Pallet.PalletStatusId AS PalletStatusID, COUNT(Pack.PackID) AS Units, CAST(Pack.PackedOnDate AS DATE) AS PackedDate, SUM(Pack.Weight) AS PackWeight,
@@ -6177,7 +6178,7 @@ GO
 CREATE VIEW [dbo].[vw_RolledUpPalletListForMarketStoreSale] AS
 SELECT Pallet.PalletId, Pallet.PalletNumber, Pallet.FacilityId, Pallet.PalletTypeId AS PalletTypeID, PalletType.PalletTypeDescription AS [Pallet Type],
   Pallet.PalletStatusId AS PalletStatusID, COUNT(Pack.PackID) AS Units, CAST(Pack.PackedOnDate AS DATE) AS PackedDate, SUM(Pack.Weight) AS PackWeight,
-  HandlingUnit.CountUnitsAtPalletLevel, Pack.ProductID AS ProductId, SupplierModule.SupplierId, Product.Weight AS ProductWeight, Product.OrderUnitTypeID
+  ISNULL(HandlingUnit.CountUnitsAtPalletLevel, 0) AS CountUnitsAtPalletLevel, Pack.ProductID AS ProductId, SupplierModule.SupplierId, Product.Weight AS ProductWeight, Product.OrderUnitTypeID
 FROM [dbo].[Pack]
   INNER JOIN [dbo].[Pallet] ON Pack.PalletID = Pallet.PalletId
   INNER JOIN [dbo].[Product] ON Pack.ProductID = Product.ProductId

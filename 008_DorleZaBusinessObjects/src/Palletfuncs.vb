@@ -471,7 +471,7 @@ Partial Public Class Pallet
 
                                 ' Matches on product, quantity and supplier only, and the
                                 ' first matching row wins.
-                                Dim matchedRow As DataRow = (From ndr In rolledUpPalletData Where ndr.Item("ProductId") = palletPack.ProductId AndAlso ndr.Item("Quantity") = palletPack.Quantity AndAlso ndr.Item("SupplierId") = palletPack.Batch.Planting.SupplierModule.SupplierId).FirstOrDefault
+                                Dim matchedRow As DataRow = (From ndr In rolledUpPalletData Where ndr.Item("ProductId") = palletPack.ProductId AndAlso ndr.Item("SelectedQuantity") = palletPack.Quantity AndAlso ndr.Item("SupplierId") = palletPack.Batch.Planting.SupplierModule.SupplierId).FirstOrDefault
 
                                 If matchedRow Is Nothing Then
                                     Throw New Exception("Unable to find matching orderline")

@@ -354,6 +354,47 @@ Public Class ServiceJobsTests
     End Sub
 
     <Fact>
+    Public Sub AWholePalletOfAHandlingUnitCountedAtPalletLevelIsDespatchedAndTakenBack()
+        Dim productId As Integer
+        Dim despatchId As Integer = NewDespatch("D7", productId)
+        Dim orderId As Integer = CInt(_f.Sql("SELECT OrderID FROM dbo.Despatch WHERE DespatchID = @p0", despatchId))
+        Dim orderLineId As Integer = CInt(_f.Sql("SELECT OrderLineID FROM dbo.OrderLine WHERE OrderID = @p0", orderId))
+        _f.Sql("UPDATE dbo.[Order] SET OrderTypeID = @p0 WHERE OrderID = @p1", CInt(OrderType.OrderTypeIndex.Transfer), orderId)
+        ' A trolley of one unit of a grower's product, counted at pallet level.
+        Dim supplierId = _f.Insert("Supplier", "SupplierCode, SupplierDescription", "S7", "Grower Seven")
+        Dim plantingId = _f.Insert("Planting", "SupplierModuleId, PlantingCode", _f.Insert("SupplierModule", "SupplierId, SupplierModuleCode", supplierId, "SM7"), "PL7")
+        _f.Sql("UPDATE dbo.Product SET HandlingUnitId = @p0, OrderUnitTypeID = @p1 WHERE ProductId = @p2", _f.Insert("HandlingUnit", "HandlingUnitCode, CountUnitsAtPalletLevel", "TROLLEY", True),
+               CInt(OrderUnitType.OrderUnitTypeIndex.Pack), productId)
+        Dim palletId As Integer
+        NewPalletOfPacks(productId, 1, palletId)
+        _f.Sql("UPDATE dbo.Pack SET PlantingID = @p0, BatchId = @p1, Weight = 1 WHERE PalletID = @p2", plantingId, _f.Insert("Batch", "BatchCode, PlantingId", "B7", plantingId), palletId)
+
+        Dim products As New DataTable("Products")
+        For Each column In {"ProductId", "SupplierId", "OrderLineID"}
+            products.Columns.Add(column, GetType(Integer))
+        Next
+        products.Columns.Add("PackDate", GetType(Date))
+        For Each column In {"UnitQuantity", "Price", "Amount"}
+            products.Columns.Add(column, GetType(Decimal))
+        Next
+        products.Rows.Add(productId, supplierId, orderLineId, Today, 1D, 4.5D, 4.5D)
+        Dim errMsg As String = ""
+        Dim unavailable As String() = Nothing
+        Assert.True(_service.DespatchProducts(orderId, Util.GetCompressedDataTableBytes(products), errMsg, unavailable) IsNot Nothing, errMsg)
+        ' The whole pallet goes, its pack to the line.
+        Assert.Equal(palletId, CInt(_f.Sql("SELECT PalletId FROM dbo.DespatchPallet WHERE DespatchId = @p0", despatchId)))
+        Assert.Equal(orderLineId, CInt(_f.Sql("SELECT DispatchedOrderLineId FROM dbo.DespatchPack WHERE DespatchId = @p0 AND PalletId = @p1", despatchId, palletId)))
+
+        ' Taken back, it is off the despatch and in store at the despatch's facility with its pack.
+        products.Rows(0)("UnitQuantity") = -1D
+        Assert.True(_service.DespatchProducts(orderId, Util.GetCompressedDataTableBytes(products), errMsg, unavailable) IsNot Nothing, errMsg)
+        Assert.Equal(0, CInt(_f.Sql("SELECT COUNT(*) FROM dbo.DespatchPallet WHERE DespatchId = @p0", despatchId)))
+        Assert.Equal(0, CInt(_f.Sql("SELECT COUNT(*) FROM dbo.DespatchPack WHERE DespatchId = @p0", despatchId)))
+        Assert.Equal($"{CInt(PalletStatus.PalletStatusIndex.Instore)}/{_f.FacilityId()}/{CInt(PackStatus.PackStatusIndex.Instore)}", CStr(_f.Sql(
+            "SELECT CONCAT(pa.PalletStatusId, '/', pa.FacilityId, '/', pk.PackStatusID) FROM dbo.Pallet pa JOIN dbo.Pack pk ON pk.PalletID = pa.PalletId WHERE pa.PalletId = @p0", palletId)))
+    End Sub
+
+    <Fact>
     Public Sub LocatedPalletsAreDespatchedTheirPlaceLeftAndThePalletsAboveMovedDown()
         Dim productId As Integer
         Dim despatchId As Integer = NewDespatch("D6", productId)

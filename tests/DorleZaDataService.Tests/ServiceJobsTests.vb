@@ -356,18 +356,18 @@ Public Class ServiceJobsTests
     <Fact>
     Public Sub AWholePalletOfAHandlingUnitCountedAtPalletLevelIsDespatchedAndTakenBack()
         Dim productId As Integer
-        Dim despatchId As Integer = NewDespatch("D7", productId)
+        Dim despatchId As Integer = NewDespatch("D8", productId)
         Dim orderId As Integer = CInt(_f.Sql("SELECT OrderID FROM dbo.Despatch WHERE DespatchID = @p0", despatchId))
         Dim orderLineId As Integer = CInt(_f.Sql("SELECT OrderLineID FROM dbo.OrderLine WHERE OrderID = @p0", orderId))
         _f.Sql("UPDATE dbo.[Order] SET OrderTypeID = @p0 WHERE OrderID = @p1", CInt(OrderType.OrderTypeIndex.Transfer), orderId)
         ' A trolley of one unit of a grower's product, counted at pallet level.
-        Dim supplierId = _f.Insert("Supplier", "SupplierCode, SupplierDescription", "S7", "Grower Seven")
-        Dim plantingId = _f.Insert("Planting", "SupplierModuleId, PlantingCode", _f.Insert("SupplierModule", "SupplierId, SupplierModuleCode", supplierId, "SM7"), "PL7")
+        Dim supplierId = _f.Insert("Supplier", "SupplierCode, SupplierDescription", "S8", "Grower Eight")
+        Dim plantingId = _f.Insert("Planting", "SupplierModuleId, PlantingCode", _f.Insert("SupplierModule", "SupplierId, SupplierModuleCode", supplierId, "SM8"), "PL8")
         _f.Sql("UPDATE dbo.Product SET HandlingUnitId = @p0, OrderUnitTypeID = @p1 WHERE ProductId = @p2", _f.Insert("HandlingUnit", "HandlingUnitCode, CountUnitsAtPalletLevel", "TROLLEY", True),
                CInt(OrderUnitType.OrderUnitTypeIndex.Pack), productId)
         Dim palletId As Integer
         NewPalletOfPacks(productId, 1, palletId)
-        _f.Sql("UPDATE dbo.Pack SET PlantingID = @p0, BatchId = @p1, Weight = 1 WHERE PalletID = @p2", plantingId, _f.Insert("Batch", "BatchCode, PlantingId", "B7", plantingId), palletId)
+        _f.Sql("UPDATE dbo.Pack SET PlantingID = @p0, BatchId = @p1, Weight = 1 WHERE PalletID = @p2", plantingId, _f.Insert("Batch", "BatchCode, PlantingId", "B8", plantingId), palletId)
 
         Dim products As New DataTable("Products")
         For Each column In {"ProductId", "SupplierId", "OrderLineID"}

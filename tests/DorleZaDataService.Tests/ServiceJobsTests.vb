@@ -76,8 +76,8 @@ Public Class ServiceJobsTests
                                   _f.Insert("Grade", "GradeCode, GradeDescription", "C1", "Class 1"), _f.Insert("HandlingUnit", "HandlingUnitCode, HandlingUnitDescription", "TR", "Tray"),
                                   _f.Insert("PackType", "PackTypeCode, PackTypeDescription", "SL", "Single layer"), _f.Insert("ProductSize", "ProductSizeCode, ProductSizeDescription", "33", "Count 33"),
                                   _f.Insert("ProductColour", "ProductColourCode, ProductColourDescription", "GR", "Green"), _f.Insert("Brand", "BrandCode, BrandDescription", "BR", "House brand"))
-        Dim supplierId = _f.Insert("Supplier", "SupplierCode, SupplierDescription", "SE", "Grower E")
-        Dim plantingId = _f.Insert("Planting", "SupplierModuleId, PlantingCode", _f.Insert("SupplierModule", "SupplierId, SupplierModuleCode, SupplierModuleDescription", supplierId, "SME", "Block E"), "PLE")
+        Dim supplierId As Integer
+        Dim plantingId As Integer = NewPlanting("E", "E", supplierId)
         Dim packJobId = _f.Insert("PackJob", "PackrunID, ProductID, LabelTypeID", _f.Insert("Packrun", "PackrunCode, FacilityId", "PR-E", _f.FacilityId()), productId,
                                   _f.Insert("LabelType", "LabelTypeDescription", "Tray label"))
         Dim palletId As Integer
@@ -295,9 +295,8 @@ Public Class ServiceJobsTests
         Dim orderId As Integer = CInt(_f.Sql("SELECT OrderID FROM dbo.Despatch WHERE DespatchID = @p0", despatchId))
         Dim orderLineId As Integer = CInt(_f.Sql("SELECT OrderLineID FROM dbo.OrderLine WHERE OrderID = @p0", orderId))
         ' A box of a grower's planting, packed today to the sale's line, on a pallet in store.
-        Dim supplierId = _f.Insert("Supplier", "SupplierCode, SupplierDescription", "S5", "Grower Five")
-        Dim moduleId = _f.Insert("SupplierModule", "SupplierId, SupplierModuleCode, SupplierModuleDescription", supplierId, "SM5", "Block Five")
-        Dim plantingId = _f.Insert("Planting", "SupplierModuleId, PlantingCode", moduleId, "PL5")
+        Dim supplierId As Integer
+        Dim plantingId As Integer = NewPlanting("5", "Five", supplierId)
         Dim palletId As Integer
         NewPalletOfPacks(productId, 2, palletId)
         Dim batchId = _f.Insert("Batch", "BatchCode, PlantingId", "B5", plantingId)
@@ -307,15 +306,7 @@ Public Class ServiceJobsTests
         _f.Sql("UPDATE dbo.Pack SET PlantingID = @p0, PackedOrderLineID = @p1, BatchId = @p2 WHERE PalletID = @p3", plantingId, packedLineId, batchId, palletId)
 
         ' The tablet asks for one unit of the grower's product packed tomorrow, at a price of its own.
-        Dim products As New DataTable("Products")
-        products.Columns.Add("ProductId", GetType(Integer))
-        products.Columns.Add("SupplierId", GetType(Integer))
-        products.Columns.Add("PackDate", GetType(Date))
-        products.Columns.Add("UnitQuantity", GetType(Decimal))
-        products.Columns.Add("Price", GetType(Decimal))
-        products.Columns.Add("Amount", GetType(Decimal))
-        products.Columns.Add("OrderLineID", GetType(Integer))
-        products.Columns.Add("ProductDescription", GetType(String))
+        Dim products As DataTable = NewProductsTable()
         products.Rows.Add(productId, supplierId, Today.AddDays(1), 1D, 5.25D, 5.25D, orderLineId, "Product D5")
         ' And a unit of the boxes packed today, in store.
         products.Rows.Add(productId, supplierId, Today, 1D, 5.25D, 5.25D, orderLineId, "Product D5")
@@ -361,23 +352,16 @@ Public Class ServiceJobsTests
         Dim orderLineId As Integer = CInt(_f.Sql("SELECT OrderLineID FROM dbo.OrderLine WHERE OrderID = @p0", orderId))
         _f.Sql("UPDATE dbo.[Order] SET OrderTypeID = @p0 WHERE OrderID = @p1", CInt(OrderType.OrderTypeIndex.Transfer), orderId)
         ' A trolley of one unit of a grower's product, counted at pallet level.
-        Dim supplierId = _f.Insert("Supplier", "SupplierCode, SupplierDescription", "S8", "Grower Eight")
-        Dim plantingId = _f.Insert("Planting", "SupplierModuleId, PlantingCode", _f.Insert("SupplierModule", "SupplierId, SupplierModuleCode", supplierId, "SM8"), "PL8")
+        Dim supplierId As Integer
+        Dim plantingId As Integer = NewPlanting("8", "Eight", supplierId)
         _f.Sql("UPDATE dbo.Product SET HandlingUnitId = @p0, OrderUnitTypeID = @p1 WHERE ProductId = @p2", _f.Insert("HandlingUnit", "HandlingUnitCode, CountUnitsAtPalletLevel", "TROLLEY", True),
                CInt(OrderUnitType.OrderUnitTypeIndex.Pack), productId)
         Dim palletId As Integer
         NewPalletOfPacks(productId, 1, palletId)
         _f.Sql("UPDATE dbo.Pack SET PlantingID = @p0, BatchId = @p1, Weight = 1 WHERE PalletID = @p2", plantingId, _f.Insert("Batch", "BatchCode, PlantingId", "B8", plantingId), palletId)
 
-        Dim products As New DataTable("Products")
-        For Each column In {"ProductId", "SupplierId", "OrderLineID"}
-            products.Columns.Add(column, GetType(Integer))
-        Next
-        products.Columns.Add("PackDate", GetType(Date))
-        For Each column In {"UnitQuantity", "Price", "Amount"}
-            products.Columns.Add(column, GetType(Decimal))
-        Next
-        products.Rows.Add(productId, supplierId, orderLineId, Today, 1D, 4.5D, 4.5D)
+        Dim products As DataTable = NewProductsTable()
+        products.Rows.Add(productId, supplierId, Today, 1D, 4.5D, 4.5D, orderLineId, "Product D8")
         Dim errMsg As String = ""
         Dim unavailable As String() = Nothing
         Assert.True(_service.DespatchProducts(orderId, Util.GetCompressedDataTableBytes(products), errMsg, unavailable) IsNot Nothing, errMsg)
@@ -421,8 +405,8 @@ Public Class ServiceJobsTests
     Public Sub APackOfAPartAllocatedPalletIsMovedOntoAPalletOfItsOwnForTheDespatch()
         Dim productId As Integer
         Dim despatchId As Integer = NewDespatch("D7", productId)
-        Dim supplierId = _f.Insert("Supplier", "SupplierCode, SupplierDescription", "S7", "Grower Seven")
-        Dim plantingId = _f.Insert("Planting", "SupplierModuleId, PlantingCode", _f.Insert("SupplierModule", "SupplierId, SupplierModuleCode, SupplierModuleDescription", supplierId, "SM7", "Block Seven"), "PL7")
+        Dim supplierId As Integer
+        Dim plantingId As Integer = NewPlanting("7", "Seven", supplierId)
         Dim palletId As Integer
         Dim number As String = NewPalletOfPacks(productId, 2, palletId)
         _f.Sql("UPDATE dbo.Pack SET PlantingID = @p0 WHERE PalletID = @p1", plantingId, palletId)
@@ -472,6 +456,27 @@ Public Class ServiceJobsTests
                       palletId, CInt(PackStatus.PackStatusIndex.Instore), _f.FacilityId(), 5, Today, Today.AddDays(20))
         Next
         Return number
+    End Function
+
+    ''' <summary>A grower S{code} with a block SM{code} and its planting PL{code}; answers the planting.</summary>
+    Private Function NewPlanting(code As String, name As String, ByRef supplierId As Integer) As Integer
+        supplierId = _f.Insert("Supplier", "SupplierCode, SupplierDescription", "S" & code, "Grower " & name)
+        Dim moduleId = _f.Insert("SupplierModule", "SupplierId, SupplierModuleCode, SupplierModuleDescription", supplierId, "SM" & code, "Block " & name)
+        Return _f.Insert("Planting", "SupplierModuleId, PlantingCode", moduleId, "PL" & code)
+    End Function
+
+    ''' <summary>The products table that the counter tablet sends DespatchProducts, one row a product line.</summary>
+    Private Shared Function NewProductsTable() As DataTable
+        Dim products As New DataTable("Products")
+        products.Columns.Add("ProductId", GetType(Integer))
+        products.Columns.Add("SupplierId", GetType(Integer))
+        products.Columns.Add("PackDate", GetType(Date))
+        products.Columns.Add("UnitQuantity", GetType(Decimal))
+        products.Columns.Add("Price", GetType(Decimal))
+        products.Columns.Add("Amount", GetType(Decimal))
+        products.Columns.Add("OrderLineID", GetType(Integer))
+        products.Columns.Add("ProductDescription", GetType(String))
+        Return products
     End Function
 
 #End Region

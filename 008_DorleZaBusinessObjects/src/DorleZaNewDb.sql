@@ -6157,7 +6157,7 @@ GO
 -- product, grower (the pack's planting's supplier) and pack day, with their count (Units) and weight; the product's weight and
 -- order unit, its handling unit's CountUnitsAtPalletLevel. The rolled-up view holds the pallets whose handling unit counts its
 -- units at pallet level, the other the rest, so that the merge lists each pallet once. Both read CountUnitsAtPalletLevel through
--- ISNULL, so that the merged columns have one type.
+-- ISNULL, so that the merged columns have one type (the SQL Server stand-in gives ISNULL of a bit column as a number).
 CREATE VIEW [dbo].[vw_PalletListForMarketStoreSale] AS
 SELECT Pallet.PalletId, Pallet.PalletNumber, Pallet.FacilityId, Pallet.PalletTypeId AS PalletTypeID, PalletType.PalletTypeDescription AS [Pallet Type],
   Pallet.PalletStatusId AS PalletStatusID, COUNT(Pack.PackID) AS Units, CAST(Pack.PackedOnDate AS DATE) AS PackedDate, SUM(Pack.Weight) AS PackWeight,

@@ -5417,6 +5417,25 @@ FROM [dbo].[TransPallet]
   LEFT JOIN [dbo].[PalletIndicator] ON TransPallet.PalletIndicatorId = PalletIndicator.PalletIndicatorId
   LEFT JOIN [dbo].[PalletIndicatorType] ON PalletIndicator.PalletIndicatorTypeId = PalletIndicatorType.PalletIndicatorTypeId;
 GO
+-- issue 19 / pack enquiry (the data service's FM_GetTransactionDetailsForPackEnquiry: TransHeader.GetOutwardsTransDetailsDatasource for a pack's own transactions): the packs of a transaction
+CREATE VIEW [dbo].[vw_OutwardsTransPack] AS
+SELECT TransPack.TransHeaderID AS TransHeaderId, TransPack.PackID, TransPack.PackNumber, Product.ProductCode, Product.ProductDescription,
+  Packrun.PackrunCode, Pallet.PalletNumber, PackStatus.PackStatusDescription, PackType.PackTypeDescription, TransPack.WriteOffValue,
+  ReasonForLoss.ReasonForLossDescription, ReworkRun.ReworkRunCode, ReworkResult.ReworkResultDescription, PickRate.PickRateDescription,
+  Planting.PlantingCode, Batch.BatchCode
+FROM [dbo].[TransPack]
+  LEFT JOIN [dbo].[Product] ON TransPack.ProductID = Product.ProductId
+  LEFT JOIN [dbo].[Packrun] ON TransPack.PackrunID = Packrun.PackrunId
+  LEFT JOIN [dbo].[Pallet] ON TransPack.PalletID = Pallet.PalletId
+  LEFT JOIN [dbo].[PackStatus] ON TransPack.PackStatusID = PackStatus.PackStatusID
+  LEFT JOIN [dbo].[PackType] ON Product.PackTypeId = PackType.PackTypeId
+  LEFT JOIN [dbo].[ReasonForLoss] ON TransPack.ReasonForLossID = ReasonForLoss.ReasonForLossID
+  LEFT JOIN [dbo].[ReworkRun] ON TransPack.ReworkRunId = ReworkRun.ReworkRunId
+  LEFT JOIN [dbo].[ReworkResult] ON TransPack.ReworkResultId = ReworkResult.ReworkResultId
+  LEFT JOIN [dbo].[PickRate] ON TransPack.PickRateId = PickRate.PickRateId
+  LEFT JOIN [dbo].[Planting] ON TransPack.PlantingID = Planting.PlantingId
+  LEFT JOIN [dbo].[Batch] ON TransPack.BatchId = Batch.BatchId;
+GO
 -- issue 24, AlratraDataExport (010): trays packed per day, grower, product and season. The packer is the packing
 -- facility's, the grower the planting's supplier, the season the one whose dates hold the pack date.
 CREATE VIEW [dbo].[vw_ALRATRADataExport] AS

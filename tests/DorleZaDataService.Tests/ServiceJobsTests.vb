@@ -78,8 +78,9 @@ Public Class ServiceJobsTests
                                   _f.Insert("ProductColour", "ProductColourCode, ProductColourDescription", "GR", "Green"), _f.Insert("Brand", "BrandCode, BrandDescription", "BR", "House brand"))
         Dim supplierId As Integer
         Dim plantingId As Integer = NewPlanting("E", "E", supplierId)
-        Dim packJobId = _f.Insert("PackJob", "PackrunID, ProductID, LabelTypeID", _f.Insert("Packrun", "PackrunCode, FacilityId", "PR-E", _f.FacilityId()), productId,
-                                  _f.Insert("LabelType", "LabelTypeDescription", "Tray label"))
+        Dim labelTypeId = _f.Insert("LabelType", "LabelTypeDescription", "Tray label")
+        _f.Sql("UPDATE dbo.Product SET LabelTypeID = @p0 WHERE ProductId = @p1", labelTypeId, productId)
+        Dim packJobId = _f.Insert("PackJob", "PackrunID, ProductID, LabelTypeID", _f.Insert("Packrun", "PackrunCode, FacilityId", "PR-E", _f.FacilityId()), productId, labelTypeId)
         Dim palletId As Integer
         Dim packNumber As String = NewPalletOfPacks(productId, 1, palletId) & "01"
         _f.Sql("UPDATE dbo.Pack SET PackJobID = @p0, PlantingID = @p1, ReasonForLossID = @p2, FieldPackQualityId = @p3 WHERE PalletID = @p4", packJobId, plantingId,
@@ -96,6 +97,17 @@ Public Class ServiceJobsTests
 
         Dim ex = Assert.ThrowsAny(Of ServiceModel.FaultException)(Sub() _service.GetSubPackDetails("999999999"))
         Assert.Contains("Unable to open pack record", ex.Message)
+
+        ' The tablet's enquiry: the pack with its transactions, and the detail of one (a rework of the pack).
+        Dim reworkId = _f.Insert("TransHeader", "TransTypeId, TransactionDate, ComputerName", CInt(DorleZa.Interfaces.DorleZaConstants.TransTypeIndex.PackRework), Now, "line1")
+        _f.Insert("TransPack", "TransHeaderID, PackID, PackNumber, ProductID, PalletID, PlantingID", reworkId, packId, packNumber, productId, palletId, plantingId)
+        Dim enquiry As MobilePackEnquiryModel = _service.FM_GetPackForEnquiry(packNumber)
+        Assert.Equal("Hayward/Tray label/Block E", String.Join("/", enquiry.Variety, enquiry.LabelType, enquiry.SupplierModule))
+        Dim rework = Assert.Single(enquiry.Transactions)
+        Assert.Equal((reworkId, "PackRework", "line1"), (rework.Id, rework.Type, rework.PC))
+        Dim details = _service.FM_GetTransactionDetailsForPackEnquiry(packId, reworkId)
+        Assert.Equal("PE1/Single layer", details.Single(Function(d) d.ColumnName = "ProductCode").Values.Single() & "/" & details.Single(Function(d) d.ColumnName = "Pack Type").Values.Single())
+        Assert.ThrowsAny(Of ServiceModel.FaultException)(Sub() _service.FM_GetPackForEnquiry("PACK-X"))
     End Sub
 
 #End Region

@@ -126,6 +126,8 @@ Public Class ServiceJobsTests
         Assert.True(_service.GetLocationRooms().Rows.Cast(Of DataRow).Any(Function(r) CInt(r("ID")) = roomId), "GetLocationRooms")
         Assert.True(_service.GetLocationRows().Rows.Cast(Of DataRow).Any(Function(r) CInt(r("ID")) = rowId), "GetLocationRows")
         Assert.True(_service.GetLocationMapRooms(facilityId).Rows.Cast(Of DataRow).Any(Function(r) CInt(r("ID")) = mapRoomId), "GetLocationMapRooms")
+        ' PrintingService.asmx serves the same operation to the handhelds' ASMX clients.
+        Assert.True(_f.Client(Of IPrintingServiceAsmx)("PrintingService.asmx").GetLocationMapRooms(facilityId).Rows.Cast(Of DataRow).Any(Function(r) CInt(r("ID")) = mapRoomId), "asmx")
         Dim map As DataTable = _service.FetchLocationRoomMapsForFacility(facilityId)
         Assert.Equal("R", map.Rows.Cast(Of DataRow).Single(Function(r) CInt(r("LocationRoomAreaId")) = mapAreaId)("LocationRowCode"))
 
@@ -770,5 +772,12 @@ Public Class ServiceJobsTests
     End Sub
 
 #End Region
+
+    ''' <summary>PrintingService.asmx's GetLocationMapRooms as an ASMX client calls it (the SOAPAction of its WebMethod).</summary>
+    <ServiceModel.ServiceContract(Namespace:="http://tempuri.org/")>
+    Public Interface IPrintingServiceAsmx
+        <ServiceModel.OperationContract(Action:="http://tempuri.org/GetLocationMapRooms"), ServiceModel.XmlSerializerFormat>
+        Function GetLocationMapRooms(facilityId As Integer) As DataTable
+    End Interface
 
 End Class

@@ -6064,6 +6064,11 @@ GO
 INSERT INTO [dbo].[LocationRoom] ([LocationRoomId], [LocationRoomCode], [LocationRoomDescription]) VALUES (-1, 'N/A', 'N/A');
 INSERT INTO [dbo].[LocationRow] ([LocationRowId], [LocationRowCode]) VALUES (-1, 'N/A');
 GO
+-- issue 19 / coolstore (the data service's FetchScannedPalletForLocationRoom and FetchPalletDataForLocationRoom join a pallet's
+-- column and height and show '' for LocationColumnId or LocationHeightId -1, the ids of a pallet located at no column or height)
+INSERT INTO [dbo].[LocationColumn] ([LocationColumnId], [LocationColumnCode]) VALUES (-1, 0);
+INSERT INTO [dbo].[LocationHeight] ([LocationHeightId], [LocationHeightCode]) VALUES (-1, 0);
+GO
 -- issue 19 / truck loads (the data service's PrintTruckLoad: ReportDataFactory.GetTruckLoadsReportDataSource, which groups
 -- it by pallet): one row a pack of each pallet on a truck load (Quantity 1), with its driver, transport company, the despatch
 -- it was loaded for, that despatch's order, customer and address; the spaces loaded, which no table holds, NULL.

@@ -151,6 +151,31 @@ Public Class ServiceJobsTests
         Assert.Equal(1, CInt(_f.Sql("SELECT COUNT(*) FROM dbo.TransPallet tp JOIN dbo.TransHeader th ON th.TransHeaderId = tp.TransHeaderID WHERE th.TransTypeId = 37 AND th.AppUserId > 0 AND tp.PalletID = @p0 AND tp.LocationRowId = @p1", palletId, mapRowId)))
     End Sub
 
+    <Fact>
+    Public Sub TheHandheldsListARoomsPalletsAndShowAScannedPalletsPlace()
+        Dim facilityId As Integer = _f.FacilityId()
+        Dim roomId As Integer, rowId As Integer, areaId As Integer
+        MakeRoom("CS2", False, roomId, areaId, rowId)
+        Dim productId = _f.Insert("Product", "ProductCode, ProductDescription", "PRD10", "Product D10")
+        Dim supplierId As Integer
+        Dim plantingId As Integer = NewPlanting("10", "Ten", supplierId)
+        Dim palletId As Integer
+        Dim number As String = NewPalletOfPacks(productId, 2, palletId)
+        ' The packs come from a batch of the grower's planting; the pallet's lines are made from them as a pack move makes them.
+        _f.Sql("UPDATE dbo.Pack SET PlantingID = @p0, BatchId = @p1 WHERE PalletID = @p2", plantingId, _f.Insert("Batch", "BatchCode, PlantingId", "B10", plantingId), palletId)
+        _f.Sql("EXEC dbo.sp_UpdatePalletLines @p0", palletId)
+        Dim errMsg As String = ""
+        Assert.Equal("True", _service.LocateScannedPallet(number, roomId, rowId, 2, errMsg))
+
+        ' Located in a row and column, at no height.
+        Dim scanned As DataRow = _service.FetchScannedPalletForLocationRoom(number).Rows.Cast(Of DataRow).Single()
+        Assert.Equal(("PRD10", 2D, "CS2 R 2 "), (CStr(scanned("ProductCode")), CDec(scanned("Quantity")), CStr(scanned("CurrentLocation"))))
+        Dim inRoom As DataRow = _service.FetchPalletDataForLocationRoom("CS2", facilityId).Rows.Cast(Of DataRow).Single()
+        Assert.Equal(number, CStr(inRoom("PalletNumber")))
+        ' A room with no pallets gives no table.
+        Assert.Null(_service.FetchPalletDataForLocationRoom("NONE", facilityId))
+    End Sub
+
     ''' <summary>A room with one area and one row R of two columns and two heights.</summary>
     Private Sub MakeRoom(code As String, mapRoom As Boolean, ByRef roomId As Integer, ByRef areaId As Integer, ByRef rowId As Integer)
         roomId = _f.Insert("LocationRoom", "LocationRoomCode, LocationRoomDescription, FacilityId, Columns, ColumnCapacity, CapacityValidation, AllowRoomOnly, AllowRowOnly, IsCoolstoreMapRoom",
@@ -196,6 +221,8 @@ Public Class ServiceJobsTests
         Dim despatch As DataRow = _service.GetDespatches(True, facilityId, True).Rows.Cast(Of DataRow).Single(Function(r) CInt(r("DespatchID")) = despatchId)
         Assert.Equal("Counter Customer", despatch("Customer"))
         Assert.Equal("Front Desk", despatch("CareOf"))
+        ' The handhelds' list of the facility's despatches (PrintingService.asmx's) holds it too.
+        Assert.Contains(_service.FetchDespatchesForFacility(facilityId).Rows.Cast(Of DataRow), Function(r) CInt(r("ID")) = despatchId)
         Assert.Equal("", _service.SetDespatchLoadingComplete(despatchId, True))
         Assert.True(CBool(_f.Sql("SELECT LoadingComplete FROM dbo.Despatch WHERE DespatchID = @p0", despatchId)))
         Assert.DoesNotContain(_service.GetDespatches(False, facilityId, True).Rows.Cast(Of DataRow), Function(r) CInt(r("DespatchID")) = despatchId)
@@ -770,6 +797,7 @@ Public Class ServiceJobsTests
         Assert.Equal("V9", args.InwardDs.Rows.Cast(Of DataRow).Single()("VarietyCode"))
         Assert.Equal(1, args.RejectQuantity)
     End Sub
+
 
 #End Region
 

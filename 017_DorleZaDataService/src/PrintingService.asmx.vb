@@ -491,7 +491,7 @@ Partial Public Class PrintingService
     <WebMethod(Description:="Fetches orders by order date")>
     Public Function FetchCustomerOrdersByOrderDate(ByVal orderDate As Date) As List(Of MobileOrderModel) Implements IFreshMobileContract.FetchCustomerOrdersByOrderDate
         Dim cdf As New OrderDataFetch(MainSysArgs)
-        Dim resp = cdf.FetchCustomerOrders(orderDate)
+        Dim resp = cdf.FetchCustomerOrdersByOrderDate(orderDate)
         Return resp
     End Function
 

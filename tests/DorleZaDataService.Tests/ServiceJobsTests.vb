@@ -621,6 +621,11 @@ Public Class ServiceJobsTests
         Dim made As MobileOrderModel = created.Data.Single()
         Assert.True(made.Id > 0, String.Join("; ", made.ValidationErrors))
         Assert.Equal("PO-7", CStr(_f.Sql("SELECT PONumber FROM dbo.[Order] WHERE OrderID = @p0 AND CustomerID = @p1", made.Id, customerId)))
+        ' The tablet reads it back by its customer, order date, required date and status, and among the past week's.
+        For Each fetched In {_service.FetchCustomerOrders("M1"), _service.FetchCustomerOrdersByOrderDate(Today), _service.FetchCustomerOrdersByRequiredDate(Today.AddDays(2)),
+                             _service.FetchCustomerOrdersByStatus("Provisional"), _service.FetchCustomerOrdersForPastWeek(Nothing)}
+            Assert.Equal("PO-7", fetched.Single(Function(o) o.Id = made.Id).PurchaseOrderNumber)
+        Next
     End Sub
 
     <Fact>

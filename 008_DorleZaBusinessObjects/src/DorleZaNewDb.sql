@@ -5436,6 +5436,41 @@ FROM [dbo].[TransPack]
   LEFT JOIN [dbo].[Planting] ON TransPack.PlantingID = Planting.PlantingId
   LEFT JOIN [dbo].[Batch] ON TransPack.BatchId = Batch.BatchId;
 GO
+-- issue 19 / despatch (the data service's FetchDespatchOrderlineAndAllocatedData, and GetDespatchDetails when allocated pallets are
+-- in use: Despatch.GetAllocatedPalletsData): one row a pack allocated to a despatch, with its pallet, product, grower and the order
+-- line it is allocated to. Pallet, Pack and PalletProduct are the pallet's number, the pack's number and the pallet's product;
+-- Location is the pallet's room and row codes; Despatched is whether the pack is on the despatch (a DespatchPack row); the new
+-- pallet number, which no table holds, NULL.
+CREATE VIEW [dbo].[vw_DespatchAllocatePackPalletSummary] AS
+SELECT DespatchAllocatePack.DespatchID, Pallet.PalletNumber AS Pallet, Pack.PackNumber AS Pack, Product.ProductDescription AS Product, OrderLine.LineNumber,
+  PalletProduct.ProductDescription AS PalletProduct, DespatchAllocatePack.PalletId, DespatchAllocatePack.ProductId,
+  DespatchAllocatePack.DespatchedOrderLineId AS OrderLineID, OrderLine.PricePerUnit, Pack.BatchId, Pack.PackedOnDate, Pack.BestBeforeDate, Pack.HarvestDate,
+  Product.ProduceId, Product.FruitPerPack, Pack.Weight, PalletType.PalletTypeDescription, DespatchAllocatePack.PackID, OrderLine.OrderUnitTypeID,
+  ISNULL(HandlingUnit.CountUnitsAtPalletLevel, 0) AS CountUnitsAtPalletLevel, LocationRoom.LocationRoomCode + ' ' + LocationRow.LocationRowCode AS Location,
+  CAST(CASE WHEN DespatchPack.DespatchPackId IS NULL THEN 0 ELSE 1 END AS BIT) AS Despatched, Supplier.SupplierDescription AS Supplier,
+  Product.ProductCode, Product.ProductDescription, Grade.GradeDescription AS Grade, Variety.VarietyDescription AS Variety,
+  HandlingUnit.HandlingUnitDescription AS HandlingUnit, ProductSize.ProductSizeDescription AS ProductSize, CAST(NULL AS NVARCHAR(50)) AS NewPalletNumber,
+  Pallet.PalletStatusId, PalletStatus.PalletStatusDescription, Pallet.AlternatePalletNumber, Planting.PlantingCode, Supplier.SupplierCode,
+  SupplierModule.SupplierModuleCode, SupplierModule.SupplierModuleDescription, Supplier.SupplierDescription
+FROM [dbo].[DespatchAllocatePack]
+  INNER JOIN [dbo].[Pack] ON DespatchAllocatePack.PackID = Pack.PackID
+  INNER JOIN [dbo].[Pallet] ON DespatchAllocatePack.PalletId = Pallet.PalletId
+  LEFT JOIN [dbo].[Product] ON DespatchAllocatePack.ProductId = Product.ProductId
+  LEFT JOIN [dbo].[Product] AS PalletProduct ON Pallet.ProductId = PalletProduct.ProductId
+  LEFT JOIN [dbo].[OrderLine] ON DespatchAllocatePack.DespatchedOrderLineId = OrderLine.OrderLineID
+  LEFT JOIN [dbo].[PalletType] ON Pallet.PalletTypeId = PalletType.PalletTypeID
+  LEFT JOIN [dbo].[PalletStatus] ON Pallet.PalletStatusId = PalletStatus.PalletStatusID
+  LEFT JOIN [dbo].[HandlingUnit] ON Product.HandlingUnitId = HandlingUnit.HandlingUnitId
+  LEFT JOIN [dbo].[Grade] ON Product.GradeId = Grade.GradeId
+  LEFT JOIN [dbo].[Variety] ON Product.VarietyId = Variety.VarietyId
+  LEFT JOIN [dbo].[ProductSize] ON Product.ProductSizeId = ProductSize.ProductSizeId
+  LEFT JOIN [dbo].[LocationRoom] ON Pallet.LocationRoomId = LocationRoom.LocationRoomId
+  LEFT JOIN [dbo].[LocationRow] ON Pallet.LocationRowId = LocationRow.LocationRowId
+  LEFT JOIN [dbo].[Planting] ON Pack.PlantingID = Planting.PlantingId
+  LEFT JOIN [dbo].[SupplierModule] ON Planting.SupplierModuleId = SupplierModule.SupplierModuleId
+  LEFT JOIN [dbo].[Supplier] ON SupplierModule.SupplierId = Supplier.SupplierId
+  LEFT JOIN [dbo].[DespatchPack] ON DespatchPack.DespatchId = DespatchAllocatePack.DespatchID AND DespatchPack.PackId = DespatchAllocatePack.PackID;
+GO
 -- issue 24, AlratraDataExport (010): trays packed per day, grower, product and season. The packer is the packing
 -- facility's, the grower the planting's supplier, the season the one whose dates hold the pack date.
 CREATE VIEW [dbo].[vw_ALRATRADataExport] AS

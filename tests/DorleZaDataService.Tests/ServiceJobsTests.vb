@@ -443,6 +443,24 @@ Public Class ServiceJobsTests
     End Sub
 
     <Fact>
+    Public Sub TheTabletsDespatchShowsItsOrderLinesAndThePalletsAllocatedToIt()
+        Dim productId As Integer
+        Dim despatchId As Integer = NewDespatch("D11", productId)
+        Dim lineId As Integer = CInt(_f.Sql("SELECT OrderLineID FROM dbo.OrderLine WHERE ProductID = @p0", productId))
+        Dim palletId As Integer
+        Dim number As String = NewPalletOfPacks(productId, 2, palletId)
+        ' The pallet's two packs allocated to the despatch's line.
+        _f.Sql("INSERT INTO dbo.DespatchAllocatePack (DespatchID, PackID, PalletId, ProductId, DespatchedOrderLineId) SELECT @p0, PackID, PalletID, ProductID, @p1 FROM dbo.Pack WHERE PalletID = @p2",
+               despatchId, lineId, palletId)
+
+        Dim enableAllocation As Boolean, enableMatching As Boolean, allocated As New DataTable("AllocatedPallets")
+        Dim line As DataRow = _service.FetchDespatchOrderlineAndAllocatedData(despatchId, enableAllocation, enableMatching, allocated, _f.FacilityId()).Rows.Cast(Of DataRow).Single()
+        Assert.Equal(("PRD11", 10D), (CStr(line("ProductCode")), CDec(line("QuantityRemaining"))))
+        Dim pallet As DataRow = allocated.Rows.Cast(Of DataRow).Single()
+        Assert.Equal((number, "2", "1", False), (CStr(pallet("Pallet")), CStr(pallet("Packs")), CStr(pallet("LineNo")), CBool(pallet("Despatched"))))
+    End Sub
+
+    <Fact>
     Public Sub APackOfAPartAllocatedPalletIsMovedOntoAPalletOfItsOwnForTheDespatch()
         Dim productId As Integer
         Dim despatchId As Integer = NewDespatch("D7", productId)

@@ -6132,6 +6132,27 @@ FROM [dbo].[TruckLoadPallet]
   LEFT JOIN [dbo].[Customer] ON [Order].CustomerID = Customer.CustomerID
   LEFT JOIN [dbo].[EntityAddress] ON Despatch.EntityAddressID = EntityAddress.EntityAddressId;
 GO
+-- issue 19 / truck loads (the data service's GetTruckLoadPickingList): one row a pallet on a despatch, with the despatch's day,
+-- transport company and truck load number, the customer and its load priority, the pallet's room and row codes and product, and
+-- the count of the pallet's packs on the despatch
+CREATE VIEW [dbo].[vw_TruckLoadPickingList] AS
+SELECT Despatch.DespatchDate, LocationRoom.LocationRoomCode + ' ' + LocationRow.LocationRowCode AS Location, Pallet.PalletNumber,
+  TruckLoad.TruckLoadNumber AS [Load Number], Customer.CustomerCode, Product.ProductDescription, COUNT(DespatchPack.DespatchPackId) AS Quantity,
+  Customer.LoadPriority, Despatch.LocalTransportCompanyID, Pallet.PalletStatusId, DespatchPallet.PalletId, DespatchPallet.DespatchId AS DespatchID
+FROM [dbo].[DespatchPallet]
+  INNER JOIN [dbo].[Despatch] ON DespatchPallet.DespatchId = Despatch.DespatchID
+  INNER JOIN [dbo].[Pallet] ON DespatchPallet.PalletId = Pallet.PalletId
+  LEFT JOIN [dbo].[Order] ON Despatch.OrderID = [Order].OrderID
+  LEFT JOIN [dbo].[Customer] ON [Order].CustomerID = Customer.CustomerID
+  LEFT JOIN [dbo].[Product] ON Pallet.ProductId = Product.ProductId
+  LEFT JOIN [dbo].[TruckLoad] ON Despatch.TruckLoadId = TruckLoad.TruckLoadId
+  LEFT JOIN [dbo].[LocationRoom] ON Pallet.LocationRoomId = LocationRoom.LocationRoomId
+  LEFT JOIN [dbo].[LocationRow] ON Pallet.LocationRowId = LocationRow.LocationRowId
+  LEFT JOIN [dbo].[DespatchPack] ON DespatchPack.DespatchId = DespatchPallet.DespatchId AND DespatchPack.PalletId = DespatchPallet.PalletId
+GROUP BY Despatch.DespatchDate, LocationRoom.LocationRoomCode, LocationRow.LocationRowCode, Pallet.PalletNumber, TruckLoad.TruckLoadNumber,
+  Customer.CustomerCode, Product.ProductDescription, Customer.LoadPriority, Despatch.LocalTransportCompanyID, Pallet.PalletStatusId,
+  DespatchPallet.PalletId, DespatchPallet.DespatchId;
+GO
 -- issue 19 / truck loads (the data service's GetTruckLoadDespatchingList and PrintTruckLoadDispatchReport): one row a pack of
 -- each pallet despatched on a despatch of a truck load (Quantity 1; the list sums them a pallet), with the load's driver,
 -- transport company and facility, the despatch's order and customer, the pallet's room, type and product, and its truck load

@@ -591,6 +591,9 @@ Public Class ServiceJobsTests
         Assert.Equal(0, CInt(_f.Sql("SELECT COUNT(*) FROM dbo.TruckLoadPallet WHERE PalletId = @p0", palletId)))
         Registry.AppReg(_f.App.SysArgs).EnableTruckLoadDespatching = False
 
+        ' Off the truck, it is on the transport company's picking list; once on a load, not.
+        Assert.Equal(("D2", 1), (CStr(_service.GetTruckLoadPickingList(companyId).Rows.Cast(Of DataRow).Single()("CustomerCode")),
+                                 CInt(_service.GetTruckLoadPickingList(companyId).Rows(0)("Quantity"))))
         ' The tablet's list of pallets puts it on the load again, at position 1.
         Dim list As New DataTable("Pallets")
         list.Columns.Add("PalletId", GetType(Integer))
@@ -599,6 +602,7 @@ Public Class ServiceJobsTests
         Assert.True(_service.AddPalletsToTruckLoad(errMsg, truckLoadId, Util.GetCompressedDataTableBytes(list)), errMsg)
         Assert.Equal(1, CInt(_f.Sql("SELECT TruckLoadPosition FROM dbo.TruckLoadPallet WHERE PalletId = @p0 AND TruckLoadId = @p1", palletId, truckLoadId)))
         Assert.Equal(number, _service.GetTruckLoadPallets(truckLoadId).Rows.Cast(Of DataRow).Single()("Pallet").ToString())
+        Assert.Equal(0, _service.GetTruckLoadPickingList(companyId).Rows.Count)
 
         Dim departed As Date = Today.AddHours(15)
         Dim updated = _service.UpdateTruckLoad(New TruckLoadModel With {.TruckLoadId = truckLoadId, .ActualDepartureDate = departed})

@@ -592,8 +592,8 @@ Public Class ServiceJobsTests
         Registry.AppReg(_f.App.SysArgs).EnableTruckLoadDespatching = False
 
         ' Off the truck, it is on the transport company's picking list; once on a load, not.
-        Assert.Equal(("D2", 1), (CStr(_service.GetTruckLoadPickingList(companyId).Rows.Cast(Of DataRow).Single()("CustomerCode")),
-                                 CInt(_service.GetTruckLoadPickingList(companyId).Rows(0)("Quantity"))))
+        Dim picking As DataRow = _service.GetTruckLoadPickingList(companyId).Rows.Cast(Of DataRow).Single()
+        Assert.Equal(("D2", 1), (CStr(picking("CustomerCode")), CInt(picking("Quantity"))))
         ' The tablet's list of pallets puts it on the load again, at position 1.
         Dim list As New DataTable("Pallets")
         list.Columns.Add("PalletId", GetType(Integer))
@@ -824,7 +824,6 @@ Public Class ServiceJobsTests
         Assert.Equal("V9", args.InwardDs.Rows.Cast(Of DataRow).Single()("VarietyCode"))
         Assert.Equal(1, args.RejectQuantity)
     End Sub
-
 
 #End Region
 

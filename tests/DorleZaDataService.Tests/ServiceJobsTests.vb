@@ -461,6 +461,27 @@ Public Class ServiceJobsTests
     End Sub
 
     <Fact>
+    Public Sub AWhollyAllocatedPalletIsMovedOntoAPalletOfItsOwnAndDespatched()
+        Dim productId As Integer
+        Dim despatchId As Integer = NewDespatch("D12", productId)
+        Dim supplierId As Integer
+        Dim plantingId As Integer = NewPlanting("12", "Twelve", supplierId)
+        Dim palletId As Integer
+        Dim number As String = NewPalletOfPacks(productId, 2, palletId)
+        _f.Sql("UPDATE dbo.Pack SET PlantingID = @p0 WHERE PalletID = @p1", plantingId, palletId)
+        ' Both of the pallet's packs are allocated to the despatch.
+        _f.Insert("DespatchAllocatePartPallet", "DespatchID, PalletId, ProductId, SupplierId, Quantity", despatchId, palletId, productId, supplierId, 2)
+
+        Dim answer As String = _service.PartAllocatePallet(despatchId, number)
+        Assert.True(answer = "", answer)
+        ' Its packs are on a new pallet, which is on the despatch with them.
+        Dim newPalletId As Integer = CInt(_f.Sql("SELECT PalletId FROM dbo.DespatchPallet WHERE DespatchId = @p0", despatchId))
+        Assert.NotEqual(palletId, newPalletId)
+        Assert.Equal(2, CInt(_f.Sql("SELECT COUNT(*) FROM dbo.DespatchPack dp JOIN dbo.Pack p ON p.PackID = dp.PackId WHERE dp.DespatchId = @p0 AND dp.PalletId = @p1 AND p.PalletID = @p1", despatchId, newPalletId)))
+        Assert.Equal("All packs have been despatched for this pallet.", _service.PartAllocatePallet(despatchId, number))
+    End Sub
+
+    <Fact>
     Public Sub APackOfAPartAllocatedPalletIsMovedOntoAPalletOfItsOwnForTheDespatch()
         Dim productId As Integer
         Dim despatchId As Integer = NewDespatch("D7", productId)

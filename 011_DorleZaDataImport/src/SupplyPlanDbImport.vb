@@ -260,7 +260,13 @@ Public Class SupplyPlanDbImport
 
 		If _cache.ContainsKey(businessObject.ClassNameToText) = False Then
 			Dim filter As IDapperFilterArguments = businessObject.CreateFilterArguments
-			_cache.Add(businessObject.ClassNameToText, CType(businessObject.FetchListWithProperties(filter), DataTable))
+			' Dapper gives models, not rows: each model's properties become the columns of its row.
+			Dim models = businessObject.FetchListWithProperties(filter).ToList()
+			Dim properties = If(models.Count > 0, models(0).GetType().GetProperties(), New Reflection.PropertyInfo() {})
+			Dim table As New DataTable
+			For Each p In properties : table.Columns.Add(p.Name, GetType(Object)) : Next
+			For Each m In models : table.Rows.Add(properties.Select(Function(p) p.GetValue(m)).ToArray()) : Next
+			_cache.Add(businessObject.ClassNameToText, table)
 		End If
 
 

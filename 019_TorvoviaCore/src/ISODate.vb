@@ -393,10 +393,7 @@ Public Class ISODate
 
     Public Shadows Shared Function GetDateByIsoWeek(ByVal year As Integer, ByVal isoWeekNumber As Integer, ByVal weekDay As DynamicDateIsoWeekParameter.DayOfWeek) As DateTime
 
-        Dim startOfYearDate As New DateTime(year, 1, 1)      ' Start of Year
-
-        Dim dateWithWeekNumber As DateTime = DateAdd(DateInterval.WeekOfYear, isoWeekNumber - 1, startOfYearDate)
-        Return DateAdd(DateInterval.Day, -CInt(dateWithWeekNumber.DayOfWeek) + CInt(weekDay), dateWithWeekNumber)
+        Return New ISODate(year, isoWeekNumber, CInt(weekDay)).ToDate()
 
     End Function
 

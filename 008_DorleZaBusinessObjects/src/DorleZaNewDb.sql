@@ -6722,3 +6722,124 @@ FROM [dbo].[PackToSubProduct] ps
   INNER JOIN [dbo].[Product] p ON p.[ProductId] = ps.[ProductId]
 WHERE ps.[DeletedDate] > GETDATE();
 GO
+-- issue 34 / grower returns export (010 GrowerReturnExportPaymentsPlus): the grower returns not yet exported, one row a
+-- return: the load out number is its order's number, the material, fruit size and class the order line's product code,
+-- size and grade, the KPIN the grower's supplier code; trays are the packs in tray equivalents (the product's TCE), the
+-- amount the packs at the return's unit price.
+CREATE VIEW [dbo].[vw_GrowerReturnExportPaymentsPlus] AS
+SELECT o.[OrderNumber] AS [loadoutnumber], p.[ProductCode] AS [material], ps.[ProductSizeCode] AS [fruitsize],
+  g.[GradeCode] AS [fruitclass], gr.[PaymentDate] AS [datepaymentreceived], s.[SupplierCode] AS [kpin],
+  gr.[Quantity] * p.[TCE] AS [trays], gr.[Quantity] AS [packs], gr.[Quantity] * gr.[UnitPrice] AS [amount], gr.[GrowerReturnId]
+FROM [dbo].[GrowerReturn] gr
+  INNER JOIN [dbo].[Order] o ON o.[OrderID] = gr.[OrderId]
+  INNER JOIN [dbo].[OrderLine] ol ON ol.[OrderLineID] = gr.[OrderLineId]
+  INNER JOIN [dbo].[Supplier] s ON s.[SupplierId] = gr.[SupplierId]
+  LEFT JOIN [dbo].[Product] p ON p.[ProductId] = ol.[ProductID]
+  LEFT JOIN [dbo].[ProductSize] ps ON ps.[ProductSizeId] = p.[ProductSizeId]
+  LEFT JOIN [dbo].[Grade] g ON g.[GradeId] = p.[GradeId]
+WHERE gr.[Exported] = 0 AND gr.[DeletedDate] > GETDATE();
+GO
+-- issue 34 / custom-format export of a packrun (010 PackrunCustomFileExport): a packrun, one row a pallet allocated to it
+-- (Pallet.AllocatedPackrunId; a packrun with none gives one row without a pallet) with the pallet's product, its variety,
+-- grade, produce, handling unit, size and brand; the 10-digit pallet number is the pallet number's last ten digits.
+CREATE VIEW [dbo].[vw_CustomFileExportPackrunData] AS
+SELECT pr.[PackrunId], pa.[PalletNumber] AS [AllocatedPalletNumber], RIGHT(pa.[PalletNumber], 10) AS [AllocatedPalletNumber10Digit],
+  p.[ProductCode] AS [AllocatedProductCode], p.[ProductDescription] AS [AllocatedProductDescription],
+  v.[VarietyCode] AS [AllocatedProductVarietyCode], v.[VarietyDescription] AS [AllocatedProductVarietyDescription],
+  g.[GradeCode] AS [AllocatedProductGradeCode], g.[GradeDescription] AS [AllocatedProductGradeDescription],
+  pd.[ProduceCode] AS [AllocatedProductProduceCode], pd.[ProduceDescription] AS [AllocatedProductProduceDescription],
+  hu.[HandlingUnitCode] AS [AllocatedProductHandlingUnitCode], hu.[HandlingUnitDescription] AS [AllocatedProductHandlingUnitDescription],
+  ps.[ProductSizeCode] AS [AllocatedProductSizeCode], ps.[ProductSizeDescription] AS [AllocatedProductSizeDescription],
+  b.[BrandCode] AS [AllocatedProductBrandCode], b.[BrandDescription] AS [AllocatedProductBrandDescription],
+  pr.[PackrunCode], pr.[Comments], pr.[StartDateTime] AS [StartDate], pr.[Instructions]
+FROM [dbo].[Packrun] pr
+  LEFT JOIN [dbo].[Pallet] pa ON pa.[AllocatedPackrunId] = pr.[PackrunId] AND pa.[DeletedDate] > GETDATE()
+  LEFT JOIN [dbo].[Product] p ON p.[ProductId] = pa.[ProductId]
+  LEFT JOIN [dbo].[Variety] v ON v.[VarietyId] = p.[VarietyId]
+  LEFT JOIN [dbo].[Grade] g ON g.[GradeId] = p.[GradeId]
+  LEFT JOIN [dbo].[Produce] pd ON pd.[ProduceId] = p.[ProduceId]
+  LEFT JOIN [dbo].[HandlingUnit] hu ON hu.[HandlingUnitId] = p.[HandlingUnitId]
+  LEFT JOIN [dbo].[ProductSize] ps ON ps.[ProductSizeId] = p.[ProductSizeId]
+  LEFT JOIN [dbo].[Brand] b ON b.[BrandId] = p.[BrandID];
+GO
+-- issue 34 / custom-format export of an inwards receipt (010 InwardsReceiptCustomFileExport): a receipt, one row a line of
+-- each of its pallets (InwardsReceiptPallet, PalletLine) with the line's product (produce, variety, brand, grade, size,
+-- handling unit, country of origin, growing method) and batch planting, the pallet's type, the receipt's grower, transport
+-- company and shipment (booking, release, waybill, vessel, voyage, load port, shipping company, departure) and container;
+-- TCE is the packs in tray equivalents, gross weight the line's weight with the handling units' and pallet's tare.
+-- No table holds a planting description: NULL.
+CREATE VIEW [dbo].[vw_InwardsReceiptEdiFileExport] AS
+SELECT sh.[BookingRefNo], pd.[ProduceCode], pd.[ProduceDescription], hu.[HandlingUnitCode], hu.[HandlingUnitDescription],
+  v.[VarietyCode], v.[VarietyDescription], b.[BrandCode], b.[BrandDescription], g.[GradeCode], g.[GradeDescription],
+  sc.[ShippingContainerNumber] AS [ContainerNumber], sh.[ContainerReleaseNo], sh.[WaybillNumber], ir.[DestinationPort],
+  lp.[PortCode] AS [LoadPort], pt.[PalletTypeCode], pt.[PalletTypeDescription], ir.[InwardsReceiptNumber], ir.[ReceiptedDate],
+  pa.[PalletNumber] AS [InwardsReceiptPalletNumber], RIGHT(pa.[PalletNumber], 10) AS [InwardsReceiptPalletNumber10Digit],
+  ir.[ExternalLoadNumber], ir.[ExternalLoadRef], co.[CountryOfOriginCode] AS [CountryOfOrigin], gm.[Code] AS [GrowingMethodCode],
+  gm.[Description] AS [GrowingMethodDescription], ct.[ContainerTypeCode] AS [ContainerType], sh.[EstimatedDepartureDate] AS [ETD],
+  ir.[ETA], CAST(pl.[Quantity] AS INT) AS [PackQuantity], ps.[ProductSizeCode], ps.[ProductSizeDescription],
+  st.[ShipmentTypeDescription] AS [ShipmentType], shc.[ShippingCompanyName] AS [ShippingCompany], plt.[PlantingCode],
+  CAST(NULL AS NVARCHAR(50)) AS [PlantingDescription], s.[SupplierCode], s.[SupplierDescription], sm.[SupplierModuleCode],
+  sm.[SupplierModuleDescription], pl.[Quantity] * p.[TCE] AS [TCE], tc.[TransportCompanyDescription] AS [TransportCompany],
+  sh.[Voyage], vs.[VesselDescription] AS [Vessel], pl.[Weight], pl.[Weight] AS [NettWeight],
+  pl.[Weight] + pl.[Quantity] * hu.[TareWeight] + pt.[TareWeight] AS [GrossWeight], ir.[InwardsReceiptId], p.[ProductCode],
+  p.[ProductDescription], p.[Weight] AS [SpecWeight]
+FROM [dbo].[InwardsReceipt] ir
+  INNER JOIN [dbo].[InwardsReceiptPallet] irp ON irp.[InwardsReceiptId] = ir.[InwardsReceiptId] AND irp.[DeletedDate] > GETDATE()
+  INNER JOIN [dbo].[Pallet] pa ON pa.[PalletId] = irp.[PalletId]
+  INNER JOIN [dbo].[PalletLine] pl ON pl.[PalletId] = pa.[PalletId] AND pl.[DeletedDate] > GETDATE()
+  LEFT JOIN [dbo].[Product] p ON p.[ProductId] = pl.[ProductId]
+  LEFT JOIN [dbo].[Produce] pd ON pd.[ProduceId] = p.[ProduceId]
+  LEFT JOIN [dbo].[Variety] v ON v.[VarietyId] = p.[VarietyId]
+  LEFT JOIN [dbo].[Brand] b ON b.[BrandId] = p.[BrandID]
+  LEFT JOIN [dbo].[Grade] g ON g.[GradeId] = p.[GradeId]
+  LEFT JOIN [dbo].[ProductSize] ps ON ps.[ProductSizeId] = p.[ProductSizeId]
+  LEFT JOIN [dbo].[HandlingUnit] hu ON hu.[HandlingUnitId] = p.[HandlingUnitId]
+  LEFT JOIN [dbo].[CountryOfOrigin] co ON co.[CountryOfOriginId] = p.[CountryOfOriginId]
+  LEFT JOIN [dbo].[GrowingMethod] gm ON gm.[GrowingMethodId] = p.[GrowingMethodId]
+  LEFT JOIN [dbo].[PalletType] pt ON pt.[PalletTypeID] = pa.[PalletTypeId]
+  LEFT JOIN [dbo].[Batch] ba ON ba.[BatchId] = pl.[BatchId]
+  LEFT JOIN [dbo].[Planting] plt ON plt.[PlantingId] = ba.[PlantingId]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = plt.[SupplierModuleId]
+  LEFT JOIN [dbo].[Supplier] s ON s.[SupplierId] = ir.[SupplierId]
+  LEFT JOIN [dbo].[TransportCompany] tc ON tc.[TransportCompanyId] = ir.[TransportCompanyId]
+  LEFT JOIN [dbo].[Shipment] sh ON sh.[ShipmentId] = ir.[ShipmentId]
+  LEFT JOIN [dbo].[Port] lp ON lp.[PortId] = sh.[LoadPortId]
+  LEFT JOIN [dbo].[ShipmentType] st ON st.[ShipmentTypeId] = sh.[ShipmentTypeId]
+  LEFT JOIN [dbo].[ShippingCompany] shc ON shc.[ShippingCompanyId] = sh.[ShippingCompanyId]
+  LEFT JOIN [dbo].[Vessel] vs ON vs.[VesselId] = sh.[VesselId]
+  LEFT JOIN [dbo].[ShippingContainer] sc ON sc.[InwardsReceiptId] = ir.[InwardsReceiptId] AND sc.[DeletedDate] > GETDATE()
+  LEFT JOIN [dbo].[ContainerType] ct ON ct.[ContainerTypeId] = sc.[ContainerTypeId];
+GO
+-- issue 34 / custom-format export of operational costs (010 OperationalCostCustomFileExport): one row a cost (KeyId its
+-- id) of a purchase order (type 1, the order's sundry costs), despatch (2, its sundry costs), packrun (3, its operational
+-- costs) or credit note (4, its operational costs), ObjectID the order, despatch, packrun or credit note: the vendor with
+-- its invoice address, the vendor's invoice number and date, the sundry cost type's accounting code and tax type, the
+-- quantity at the vendor's rate (a packrun cost's rate; UnitAmount the two multiplied). No table holds a due date: NULL.
+CREATE VIEW [dbo].[vw_CustomFileExportOperationalCosts] AS
+SELECT c.[OperationalCostObjectTypeId], ot.[OperationalCostObjectTypeDescription], c.[ObjectID], c.[KeyId],
+  vd.[VendorDescription], c.[VendorInvoiceNumber], CAST(NULL AS DATETIME) AS [VendorDueDate], c.[InvoiceDate],
+  c.[Quantity] * c.[UnitPrice] AS [UnitAmount], ea.[StreetNumber] AS [VendorStreetNumber], ea.[StreetRoad] AS [VendorStreetRoad],
+  ea.[Suburb] AS [VendorSuburb], ea.[CityTown] AS [VendorCity], ea.[Country] AS [VendorCountry], ea.[PostalCode] AS [VendorPostalCode],
+  ea.[FreightAddressCode] AS [VendorFreightAddress], ea.[Region] AS [VendorRegion], sct.[AccountingCode],
+  sct.[AccountingTaxType] AS [TaxType], c.[GstApplicable], c.[Quantity], c.[UnitPrice]
+FROM (
+  SELECT 1 AS [OperationalCostObjectTypeId], [PurchaseOrderId] AS [ObjectID], [PurchaseOrderSundryCostId] AS [KeyId], [VendorId],
+    [SundryCostTypeId], [InvoiceNum] AS [VendorInvoiceNumber], [InvoiceDate], [GstApplicable], [Quantity], [VendorRate] AS [UnitPrice]
+  FROM [dbo].[PurchaseOrderSundryCost] WHERE [DeletedDate] > GETDATE()
+  UNION ALL
+  SELECT 2, [DespatchID], [DespatchSundryCostId], [VendorId], [SundryCostTypeId], [InvoiceNum], [InvoiceDate], [GstApplicable],
+    [Quantity], [VendorRate]
+  FROM [dbo].[DespatchSundryCost] WHERE [DeletedDate] > GETDATE()
+  UNION ALL
+  SELECT 3, [PackrunId], [PackrunOperationalCostId], [VendorId], [SundryCostTypeId], NULL, NULL, [GstApplicable], [Quantity], [Rate]
+  FROM [dbo].[PackrunOperationalCost] WHERE [DeletedDate] > GETDATE()
+  UNION ALL
+  SELECT 4, [CreditNoteId], [CreditNoteOperationalCostId], [VendorId], [SundryCostTypeId], [InvoiceNumber], [InvoiceDate],
+    [GstApplicable], [Quantity], [VendorRate]
+  FROM [dbo].[CreditNoteOperationalCost] WHERE [DeletedDate] > GETDATE()
+) c
+  INNER JOIN [dbo].[OperationalCostObjectType] ot ON ot.[OperationalCostObjectTypeId] = c.[OperationalCostObjectTypeId]
+  LEFT JOIN [dbo].[SundryCostType] sct ON sct.[SundryCostTypeId] = c.[SundryCostTypeId]
+  LEFT JOIN [dbo].[Vendor] vd ON vd.[VendorId] = c.[VendorId]
+  LEFT JOIN [dbo].[EntityAddress] ea ON ea.[EntityId] = vd.[EntityId] AND ea.[IsInvoiceAddress] = 1 AND ea.[DeletedDate] > GETDATE();
+GO

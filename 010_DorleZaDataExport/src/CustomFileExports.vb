@@ -241,7 +241,7 @@ Public Class OperationalCostCustomFileExport
             If Not myResult.IsSuccessful Then Return myResult
         Next
 
-        Return New MethodResult()
+        Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
     End Function
 End Class
 

@@ -6722,3 +6722,135 @@ FROM [dbo].[PackToSubProduct] ps
   INNER JOIN [dbo].[Product] p ON p.[ProductId] = ps.[ProductId]
 WHERE ps.[DeletedDate] > GETDATE();
 GO
+-- issue 34 / Norrero freight EDI (010 NorreroEdiExport.ExportEdiFile): a despatch's packs, one row a pallet type, handling unit
+-- and variety with their units, weight and pallets; the receiver is the entity of the despatch's delivery address, the marketer
+-- the order's; Exported is the despatch's ConsignmentRequiresUpdate, which the export sets.
+CREATE VIEW [dbo].[vw_NorreRoEdiExport] AS
+SELECT d.[DespatchID], d.[DespatchRef], d.[DespatchDate], o.[OrderNumber], pt.[PalletTypeID], pt.[PalletTypeCode], pt.[PalletTypeDescription],
+  h.[HandlingUnitId], h.[HandlingUnitCode], h.[HandlingUnitDescription], SUM(pk.[Weight]) AS [TotalWeight], COUNT(pk.[PackID]) AS [Units],
+  e.[EntityId] AS [ReceiverId], e.[EntityName] AS [ReceiverName], da.[StreetNumber] AS [ReceiverStreetNumber], da.[StreetRoad] AS [ReceiverStreet],
+  da.[POBOX] AS [ReceiverPoBox], da.[Suburb] AS [ReceiverSuburb], da.[CityTown] AS [ReceiverCity], d.[ConsignmentRequiresUpdate] AS [Exported],
+  COUNT(DISTINCT dp.[PalletId]) AS [Pallets], pr.[ProduceDescription], v.[VarietyId], v.[VarietyCode], v.[VarietyDescription],
+  m.[MarketerDescription], ISNULL(cg.[EdiExportFormatId], -1) AS [EdiExportFormatId], da.[GardeLinAddress], c.[ExportCustomer]
+FROM [dbo].[DespatchPack] dp
+  INNER JOIN [dbo].[Despatch] d ON d.[DespatchID] = dp.[DespatchId]
+  INNER JOIN [dbo].[Pack] pk ON pk.[PackID] = dp.[PackId]
+  INNER JOIN [dbo].[Pallet] pa ON pa.[PalletId] = dp.[PalletId]
+  INNER JOIN [dbo].[Product] p ON p.[ProductId] = pk.[ProductID]
+  LEFT JOIN [dbo].[PalletType] pt ON pt.[PalletTypeID] = pa.[PalletTypeId]
+  LEFT JOIN [dbo].[HandlingUnit] h ON h.[HandlingUnitId] = p.[HandlingUnitId]
+  LEFT JOIN [dbo].[Variety] v ON v.[VarietyId] = p.[VarietyId]
+  LEFT JOIN [dbo].[Produce] pr ON pr.[ProduceId] = p.[ProduceId]
+  LEFT JOIN [dbo].[Order] o ON o.[OrderID] = d.[OrderID]
+  LEFT JOIN [dbo].[Customer] c ON c.[CustomerID] = o.[CustomerID]
+  LEFT JOIN [dbo].[CustomerGroup] cg ON cg.[CustomerGroupID] = c.[CustomerGroupID]
+  LEFT JOIN [dbo].[Marketer] m ON m.[MarketerId] = o.[MarketerId]
+  LEFT JOIN [dbo].[EntityAddress] da ON da.[EntityAddressId] = d.[EntityAddressID]
+  LEFT JOIN [dbo].[Entity] e ON e.[EntityId] = da.[EntityId]
+WHERE dp.[DeletedDate] > GETDATE()
+GROUP BY d.[DespatchID], d.[DespatchRef], d.[DespatchDate], o.[OrderNumber], pt.[PalletTypeID], pt.[PalletTypeCode], pt.[PalletTypeDescription],
+  h.[HandlingUnitId], h.[HandlingUnitCode], h.[HandlingUnitDescription], e.[EntityId], e.[EntityName], da.[StreetNumber], da.[StreetRoad],
+  da.[POBOX], da.[Suburb], da.[CityTown], d.[ConsignmentRequiresUpdate], pr.[ProduceDescription], v.[VarietyId], v.[VarietyCode],
+  v.[VarietyDescription], m.[MarketerDescription], cg.[EdiExportFormatId], da.[GardeLinAddress], c.[ExportCustomer];
+GO
+-- issue 34 / Dalnonex freight EDI (010 DalnonexEdiExporter.ExportEdiFile): a despatch's packs, one row a pallet, product and
+-- packrun with the count and weight of its packs (gross adds each pack's handling unit tare); Serial is filled by the export;
+-- Exported is the despatch's ConsignmentRequiresUpdate, which the export sets.
+CREATE VIEW [dbo].[vw_DalnonexFreightEdiExport] AS
+SELECT d.[DespatchID], d.[DespatchRef], o.[OrderNumber], p.[ExternalProductBarCode] AS [Barcode], p.[ProductCode], p.[ProductDescription],
+  SUM(pk.[Weight]) AS [NettWeight], SUM(pk.[Weight] + ISNULL(h.[TareWeight], 0)) AS [GrossWeight], prn.[PackrunCode],
+  CAST('' AS NVARCHAR(60)) AS [Serial], pa.[PalletNumber], COUNT(pk.[PackID]) AS [Quantity], p.[ExternalProductBarCode],
+  d.[ConsignmentRequiresUpdate] AS [Exported]
+FROM [dbo].[DespatchPack] dp
+  INNER JOIN [dbo].[Despatch] d ON d.[DespatchID] = dp.[DespatchId]
+  INNER JOIN [dbo].[Pack] pk ON pk.[PackID] = dp.[PackId]
+  INNER JOIN [dbo].[Pallet] pa ON pa.[PalletId] = dp.[PalletId]
+  INNER JOIN [dbo].[Product] p ON p.[ProductId] = pk.[ProductID]
+  LEFT JOIN [dbo].[HandlingUnit] h ON h.[HandlingUnitId] = p.[HandlingUnitId]
+  LEFT JOIN [dbo].[PackJob] j ON j.[PackJobID] = pk.[PackJobID]
+  LEFT JOIN [dbo].[Packrun] prn ON prn.[PackrunId] = j.[PackrunID]
+  LEFT JOIN [dbo].[Order] o ON o.[OrderID] = d.[OrderID]
+WHERE dp.[DeletedDate] > GETDATE()
+GROUP BY d.[DespatchID], d.[DespatchRef], o.[OrderNumber], p.[ExternalProductBarCode], p.[ProductCode], p.[ProductDescription],
+  prn.[PackrunCode], pa.[PalletNumber], d.[ConsignmentRequiresUpdate];
+GO
+-- issue 34 / Zenrolor freight EDI (010 ZenrolorEdiExporter.ExportEdiFile, despatches): a despatch's packs, one row a product
+-- (Type 0), collected from the source facility's entity address of the delivery address's type and delivered to the
+-- despatch's delivery address, each with its freight address code; the customer code is the customer's freight payee code,
+-- the item its product freight code; Exported is the despatch's ConsignmentRequiresUpdate, which the export sets.
+CREATE VIEW [dbo].[vw_FreightDespatch] AS
+SELECT d.[DespatchID] AS [ID], c.[FreightPayeeCode] AS [Customer Code], d.[DespatchDate] AS [Date], d.[DespatchRef] AS [Consignment],
+  o.[PONumber] AS [Customer Reference], ca.[FreightAddressCode] AS [Collect Address Code], ca.[StreetNumber] AS [Collect Street Number],
+  ca.[StreetRoad] AS [Collect Street Road], ca.[Suburb] AS [Collect Suburb], ca.[CityTown] AS [Collect City],
+  da.[FreightAddressCode] AS [Delivery Address Code], da.[StreetNumber] AS [Delivery Street Number], da.[StreetRoad] AS [Delivery Street Road],
+  da.[Suburb] AS [Delivery Suburb], da.[CityTown] AS [Delivery City], 0 AS [Type], d.[SupplierID], c.[CustomerCode] AS [Code],
+  de.[EntityCode] AS [Delivery Entity Code], ce.[EntityCode] AS [Collect Entity Code], da.[EntityAddressTypeId],
+  COUNT(pk.[PackID]) AS [Quantity], COUNT(DISTINCT dp.[PalletId]) AS [Pallets], fc.[ProductFreightCodeCode] AS [Product Freight Code],
+  fc.[ProductFreightCodeDescription] AS [Product Freight Description], ISNULL(da.[EntityAddressId], -1) AS [DeliveryAddressId],
+  ISNULL(ca.[EntityAddressId], -1) AS [CollectAddressId], SUM(pk.[Weight]) AS [Item Weight],
+  CONCAT(d.[DespatchRef], '-', p.[ProductCode]) AS [UniqueId], o.[DespatchDocComment], da.[CareOf],
+  ISNULL(cg.[EdiExportFormatId], -1) AS [EdiExportFormatId], d.[ConsignmentRequiresUpdate] AS [Exported]
+FROM [dbo].[DespatchPack] dp
+  INNER JOIN [dbo].[Despatch] d ON d.[DespatchID] = dp.[DespatchId]
+  INNER JOIN [dbo].[Pack] pk ON pk.[PackID] = dp.[PackId]
+  INNER JOIN [dbo].[Product] p ON p.[ProductId] = pk.[ProductID]
+  LEFT JOIN [dbo].[ProductFreightCode] fc ON fc.[ProductFreightCodeId] = p.[ProductFreightCodeID]
+  LEFT JOIN [dbo].[Order] o ON o.[OrderID] = d.[OrderID]
+  LEFT JOIN [dbo].[Customer] c ON c.[CustomerID] = o.[CustomerID]
+  LEFT JOIN [dbo].[CustomerGroup] cg ON cg.[CustomerGroupID] = c.[CustomerGroupID]
+  LEFT JOIN [dbo].[EntityAddress] da ON da.[EntityAddressId] = d.[EntityAddressID]
+  LEFT JOIN [dbo].[Entity] de ON de.[EntityId] = da.[EntityId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = d.[SourceFacilityId]
+  LEFT JOIN [dbo].[Entity] ce ON ce.[EntityId] = f.[EntityId]
+  LEFT JOIN [dbo].[EntityAddress] ca ON ca.[EntityId] = f.[EntityId] AND ca.[EntityAddressTypeId] = da.[EntityAddressTypeId]
+WHERE dp.[DeletedDate] > GETDATE()
+GROUP BY d.[DespatchID], c.[FreightPayeeCode], d.[DespatchDate], d.[DespatchRef], o.[PONumber], ca.[FreightAddressCode], ca.[StreetNumber],
+  ca.[StreetRoad], ca.[Suburb], ca.[CityTown], da.[FreightAddressCode], da.[StreetNumber], da.[StreetRoad], da.[Suburb], da.[CityTown],
+  d.[SupplierID], c.[CustomerCode], de.[EntityCode], ce.[EntityCode], da.[EntityAddressTypeId], fc.[ProductFreightCodeCode],
+  fc.[ProductFreightCodeDescription], da.[EntityAddressId], ca.[EntityAddressId], p.[ProductCode], o.[DespatchDocComment], da.[CareOf],
+  cg.[EdiExportFormatId], d.[ConsignmentRequiresUpdate];
+GO
+-- issue 34 / stock-on-hand EDI (the stock table of 008 vw_StockOnHandEDIExportList.ListAsDataTable, which 010
+-- SyviVikSOHEDIExport.ExportEDIFile writes): the packs on pallets, one row a pallet, product, packrun and batch with its
+-- count and weight of packs; grower from the pack's planting.
+CREATE VIEW [dbo].[vw_StockOnHandEDIExportList] AS
+SELECT pa.[FacilityId], f.[FacilityCode], prn.[PackrunCode], s.[SupplierId], s.[SupplierCode], sm.[SupplierModuleId], sm.[SupplierModuleCode],
+  pl.[PlantingCode], v.[VarietyId], v.[VarietyCode], g.[GradeId], g.[GradeCode], ps.[ProductSizeId], ps.[ProductSizeCode], b.[BrandId] AS [BrandID],
+  b.[BrandCode], pt.[PackTypeId], pt.[PackTypeCode], h.[HandlingUnitId], h.[HandlingUnitCode], prn.[PackrunId], MIN(pk.[PackedOnDate]) AS [PackedOnDate],
+  bt.[BatchId], bt.[BatchCode], pr.[ProduceId], pr.[ProduceCode], p.[ProductId], p.[ProductCode], p.[ProductDescription], COUNT(pk.[PackID]) AS [Packs],
+  MIN(pk.[HarvestDate]) AS [HarvestDate], pa.[PalletNumber], s.[SupplierDescription], p.[InwardsProduct], pl.[PlantingId], p.[ExternalProductCode],
+  ISNULL(pty.[IsBinPalletType], 0) AS [IsBinPalletType], SUM(pk.[Weight]) AS [Weight], p.[FruitPerPack], pa.[PalletStatusId]
+FROM [dbo].[Pack] pk
+  INNER JOIN [dbo].[Pallet] pa ON pa.[PalletId] = pk.[PalletID]
+  INNER JOIN [dbo].[Product] p ON p.[ProductId] = pk.[ProductID]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = pa.[FacilityId]
+  LEFT JOIN [dbo].[PalletType] pty ON pty.[PalletTypeID] = pa.[PalletTypeId]
+  LEFT JOIN [dbo].[PackJob] j ON j.[PackJobID] = pk.[PackJobID]
+  LEFT JOIN [dbo].[Packrun] prn ON prn.[PackrunId] = j.[PackrunID]
+  LEFT JOIN [dbo].[Batch] bt ON bt.[BatchId] = pk.[BatchId]
+  LEFT JOIN [dbo].[Planting] pl ON pl.[PlantingId] = pk.[PlantingID]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = pl.[SupplierModuleId]
+  LEFT JOIN [dbo].[Supplier] s ON s.[SupplierId] = sm.[SupplierId]
+  LEFT JOIN [dbo].[Variety] v ON v.[VarietyId] = p.[VarietyId]
+  LEFT JOIN [dbo].[Grade] g ON g.[GradeId] = p.[GradeId]
+  LEFT JOIN [dbo].[ProductSize] ps ON ps.[ProductSizeId] = p.[ProductSizeId]
+  LEFT JOIN [dbo].[Brand] b ON b.[BrandId] = p.[BrandID]
+  LEFT JOIN [dbo].[PackType] pt ON pt.[PackTypeId] = p.[PackTypeId]
+  LEFT JOIN [dbo].[HandlingUnit] h ON h.[HandlingUnitId] = p.[HandlingUnitId]
+  LEFT JOIN [dbo].[Produce] pr ON pr.[ProduceId] = p.[ProduceId]
+WHERE pk.[DeletedDate] > GETDATE() AND pa.[DeletedDate] > GETDATE()
+GROUP BY pa.[FacilityId], f.[FacilityCode], prn.[PackrunCode], s.[SupplierId], s.[SupplierCode], sm.[SupplierModuleId], sm.[SupplierModuleCode],
+  pl.[PlantingCode], v.[VarietyId], v.[VarietyCode], g.[GradeId], g.[GradeCode], ps.[ProductSizeId], ps.[ProductSizeCode], b.[BrandId], b.[BrandCode],
+  pt.[PackTypeId], pt.[PackTypeCode], h.[HandlingUnitId], h.[HandlingUnitCode], prn.[PackrunId], bt.[BatchId], bt.[BatchCode], pr.[ProduceId],
+  pr.[ProduceCode], p.[ProductId], p.[ProductCode], p.[ProductDescription], pa.[PalletNumber], s.[SupplierDescription], p.[InwardsProduct],
+  pl.[PlantingId], p.[ExternalProductCode], pty.[IsBinPalletType], p.[FruitPerPack], pa.[PalletStatusId];
+GO
+-- issue 34 / B2Be purchase-order amendment (010 B2bePOAExport.ExportPOAFile): the rows of the B2Be invoice's view
+-- (vw_B2beEdiExport: a despatch's order lines by the source facility's addresses, with the customer's delivery address).
+CREATE VIEW [dbo].[vw_B2bePoaExport] AS
+SELECT [DespatchID], [OrderID], [EntityAddressId], [PONumber], [POVersion], [OrderDate], [DispatchDate], [VendorCode], [CustomerCode],
+  [CustomerAddressCode], [CustomerStreetNumber], [CustomerStreet], [CustomerSuburb], [CustomerCity], [CustomerState], [CustomerPostCode],
+  [CustomerCountry], [CurrencyCode], [FXRate], [GSTRate], [Comment], [ProductCode], [InternalProductCode], [GTIN], [UOM], [Quantity],
+  [UnitPrice], [ProductGSTApplicable]
+FROM [dbo].[vw_B2beEdiExport];
+GO

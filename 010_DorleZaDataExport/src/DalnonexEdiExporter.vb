@@ -271,7 +271,7 @@ Public Class DalnonexEdiExporter
         End If
 
         'if ftp path is empty, don't send (default value)
-        If Not fullPath.Equals("/") AndAlso Not FtpFileUploader.UploadFile(folderFullPath, fullPath, _userName, _password, loginCheck, False) Then
+        If Not _serverPath.Equals("/") AndAlso Not FtpFileUploader.UploadFile(folderFullPath, fullPath, _userName, _password, loginCheck, False) Then
             Throw New Exception(loginCheck)
         End If
 

@@ -155,7 +155,7 @@ Public Module FreightExportExamples
     ''' port-vgm-edi smtp-port: the port container (verified gross mass) message of a container despatch
     ''' (PortEDIExportHelper.CreateAndSendEDI) e-mailed to PortEdiEmail through the mail server on 127.0.0.1 at the port,
     ''' with the sender, port and EDI entity settings; the container, its type, seal and weights, the order's shipping
-    ''' line, booking and marketer are set on the despatch first.
+    ''' line, booking, vent setting and marketer made with the despatch.
     ''' </summary>
     Public Function PortVgmEdi(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
         MailSettings(sysArgs, args(0))
@@ -166,20 +166,12 @@ Public Module FreightExportExamples
             .PortOriginCode = "NZTRG"
             .EDIEntity = "PACKHOUSE"
         End With
-        Dim despatch As Despatch = FreightDespatch(sysArgs, "VGM")
-        Dim order As New Order(sysArgs)
-        order.OpenRecord(despatch.OrderId).ThrowIfError()
-        order.ShippingCompanyId = PackingLine.Insert(sysArgs, "ShippingCompany", "ShippingCompanyName", "Ocean Line", "EDICode", "OCL")
-        order.MarketerId = PackingLine.Insert(sysArgs, "Marketer", "MarketerCode", "MKT", "MarketerDescription", "Fruit Marketer", "PortCode", "FRUITMKT")
-        order.BookingRefNo = "BK" & despatch.DespatchRef
-        order.CustomOrderNumber = "CO" & despatch.DespatchRef
-        order.SaveRecord().ThrowIfError()
-        despatch.ContainerTypeId = PackingLine.Insert(sysArgs, "ContainerType", "ContainerTypeCode", "40RF", "ContainerTypeDescription", "40ft reefer", "ISOCode", "45R1", "CommodityCode", "0808")
-        despatch.ContainerNumber = "MSKU1234565"
-        despatch.SealNumber = "SEAL42"
-        despatch.GrossWeight = 24000D
-        despatch.ContainerTareWeight = 3800D
-        despatch.SaveRecord().ThrowIfError()
+        Dim shippingLineId = PackingLine.Insert(sysArgs, "ShippingCompany", "ShippingCompanyName", "Ocean Line", "EDICode", "OCL")
+        Dim marketerId = PackingLine.Insert(sysArgs, "Marketer", "MarketerCode", "MKT", "MarketerDescription", "Fruit Marketer", "PortCode", "FRUITMKT")
+        Dim containerTypeId = PackingLine.Insert(sysArgs, "ContainerType", "ContainerTypeCode", "40RF", "ContainerTypeDescription", "40ft reefer", "ISOCode", "45R1", "CommodityCode", "0808")
+        Dim despatch As Despatch = FreightDespatch(sysArgs, "VGM",
+            {"ShippingCompanyId", shippingLineId, "MarketerId", marketerId, "BookingRefNo", "BK42", "CustomOrderNumber", "CO42", "VentSetting", 25},
+            {"ContainerTypeId", containerTypeId, "ContainerNumber", "MSKU1234565", "SealNumber", "SEAL42", "GrossWeight", 24000D, "ContainerTareWeight", 3800D})
 
         Dim errMsg As String = ""
         If Not New PortEDIExportHelper(sysArgs).CreateAndSendEDI(CInt(despatch.ID), errMsg) Then
@@ -199,16 +191,18 @@ Public Module FreightExportExamples
 
     ''' <summary>
     ''' A finalised despatch (reference prefix and time) of one order line and one pallet of four cartons, on an order of
-    ''' FREIGHTCO (PO number PO and the reference), despatched from facility FRT to FREIGHTCO's delivery address by FRTCAR.
+    ''' FREIGHTCO (PO number PO and the reference), despatched from facility FRT to FREIGHTCO's delivery address by FRTCAR;
+    ''' the order's and despatch's further columns and values as given.
     ''' </summary>
-    Private Function FreightDespatch(ByVal sysArgs As ISystemArguments, ByVal prefix As String) As Despatch
+    Private Function FreightDespatch(ByVal sysArgs As ISystemArguments, ByVal prefix As String, Optional ByVal orderColumns() As Object = Nothing,
+                                     Optional ByVal despatchColumns() As Object = Nothing) As Despatch
         Dim records = FreightRecords(sysArgs)
         Dim reference As String = prefix & Now.ToString("MMddHHmmss")
-        Dim orderId = PackingLine.Insert(sysArgs, "Order", "CustomerID", records.CustomerId, "OrderTypeID", 1, "OrderNumber", reference,
-                                         "PONumber", "PO" & reference, "OrderDate", Today.ToString("yyyyMMdd"), "RequiredDate", Today.AddDays(2).ToString("yyyyMMdd"))
-        Dim despatchId = PackingLine.Insert(sysArgs, "Despatch", "DespatchRef", reference, "DespatchDate", Today.ToString("yyyyMMdd"), "OrderID", orderId,
+        Dim orderId = PackingLine.Insert(sysArgs, "Order", New Object() {"CustomerID", records.CustomerId, "OrderTypeID", 1, "OrderNumber", reference,
+                                         "PONumber", "PO" & reference, "OrderDate", Today.ToString("yyyyMMdd"), "RequiredDate", Today.AddDays(2).ToString("yyyyMMdd")}.Concat(If(orderColumns, {})).ToArray())
+        Dim despatchId = PackingLine.Insert(sysArgs, "Despatch", New Object() {"DespatchRef", reference, "DespatchDate", Today.ToString("yyyyMMdd"), "OrderID", orderId,
                                             "EntityAddressID", records.AddressId, "SourceFacilityId", records.FacilityId, "LocalTransportCompanyID", records.CarrierId,
-                                            "Exported", 1)
+                                            "Exported", 1}.Concat(If(despatchColumns, {})).ToArray())
         PackingLine.Insert(sysArgs, "OrderLine", "OrderID", orderId, "ProductID", records.ProductId, "DespatchId", despatchId, "Quantity", 4D, "PricePerUnit", 21.5D)
         Dim palletId = StockPallet(sysArgs, records, "88" & Now.ToString("MMddHHmmss"), PalletStatus.PalletStatusIndex.Despatched, PackStatus.PackStatusIndex.Despatched)
         PackingLine.Insert(sysArgs, "DespatchPallet", "DespatchId", despatchId, "PalletId", palletId)

@@ -477,9 +477,10 @@ Public Class B2bePOAExport
     ' FTP Code
     Private Function UploadFileUsingWinscp(filePath As String, ByRef errMsg As String) As Boolean
         Try
-            ' The port is fixed at 22, and the fingerprint comes from the
-            ' PurchaseOrderFTPFingerPrint registry setting.
-            FtpFileUploader.UploadFileUsingSFTP(filePath, _server, _username, _password, _server, False, 22UI, _sftpFingerprint)
+            ' Host and port come from the format's url (port 22 when it names none), and the file goes into the
+            ' sign-in's start folder; the fingerprint comes from the PurchaseOrderFTPFingerPrint registry setting.
+            Dim sftpUri = BusinessObjects.Util.ParseSFTPUri(_server)
+            FtpFileUploader.UploadFileUsingSFTP(filePath, sftpUri.Host, _username, _password, String.Empty, False, sftpUri.Port, _sftpFingerprint)
             Return True
         Catch ex As Exception
             errMsg = ex.Message

@@ -438,11 +438,34 @@ namespace SqlServerStandIn
                 case "HOST_NAME": stringy = true; return Lit(Environment.MachineName);
                 case "APP_NAME": stringy = true; return "''";
                 case "HAS_DBACCESS": return "1";
-                case "FORMAT": case "LOG": case "CHAR": case "DATENAME": case "STUFF": case "TRY_CAST": case "TRY_CONVERT": case "TRY_PARSE": case "PARSE": case "PATINDEX": case "IDENT_CURRENT": case "OBJECTPROPERTY":
+                case "FORMAT":
+                    {   // a date in a pattern of its parts (FORMAT(d, 'yyyy-MM-dd'), as 010's B2Be amendment reads it): DATE_FORMAT
+                        string pattern = args.Count == 2 && args[1].Count == 1 && args[1][0].Kind == K.Str ? DatePattern(args[1][0].Text) : null;
+                        if (pattern == null) throw new SqlError(195, "'FORMAT' is supported by the SQL Server stand-in only for a date and a pattern of its parts.");
+                        stringy = true; return "DATE_FORMAT(" + date(0) + ", " + Lit(pattern) + ")";
+                    }
+                case "LOG": case "CHAR": case "DATENAME": case "STUFF": case "TRY_CAST": case "TRY_CONVERT": case "TRY_PARSE": case "PARSE": case "PATINDEX": case "IDENT_CURRENT": case "OBJECTPROPERTY":
                 case "COLUMNPROPERTY": case "OBJECT_NAME": case "SCHEMA_NAME": case "DATALENGTH": case "FILEPROPERTY": case "OPENQUERY": case "OPENROWSET": case "OPENJSON": case "JSON_VALUE":
                     throw new SqlError(195, "'" + name + "' is not a recognized built-in function name (not supported by the SQL Server stand-in).");
             }
             return name + "(" + Tr(kids) + ")";
+        }
+
+        /// <summary>A .NET custom date pattern of year, month, day, hour, minute and second parts as DATE_FORMAT's, else null.</summary>
+        private static string DatePattern(string pattern)
+        {
+            var parts = new[] { "yyyy", "%Y", "yy", "%y", "MM", "%m", "M", "%c", "dd", "%d", "d", "%e", "HH", "%H", "H", "%k", "hh", "%h", "mm", "%i", "ss", "%s" };
+            var r = new StringBuilder();
+            for (int i = 0; i < pattern.Length;)
+            {
+                int k = 0;
+                while (k < parts.Length && string.CompareOrdinal(pattern, i, parts[k], 0, parts[k].Length) != 0) k += 2;
+                if (k < parts.Length) { r.Append(parts[k + 1]); i += parts[k].Length; continue; }
+                if (char.IsLetter(pattern[i])) return null;
+                r.Append(pattern[i] == '%' ? "%%" : pattern[i].ToString());
+                i++;
+            }
+            return r.ToString();
         }
 
         private static string DatePart(List<Tok> arg)

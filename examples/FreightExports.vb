@@ -203,7 +203,7 @@ Public Module FreightExportExamples
         Dim despatchId = PackingLine.Insert(sysArgs, "Despatch", New Object() {"DespatchRef", reference, "DespatchDate", Today.ToString("yyyyMMdd"), "OrderID", orderId,
                                             "EntityAddressID", records.AddressId, "SourceFacilityId", records.FacilityId, "LocalTransportCompanyID", records.CarrierId,
                                             "Exported", 1}.Concat(If(despatchColumns, {})).ToArray())
-        PackingLine.Insert(sysArgs, "OrderLine", "OrderID", orderId, "ProductID", records.ProductId, "DespatchId", despatchId, "Quantity", 4D, "PricePerUnit", 21.5D)
+        PackingLine.Insert(sysArgs, "OrderLine", "OrderID", orderId, "LineNumber", "1", "ProductID", records.ProductId, "DespatchId", despatchId, "Quantity", 4D, "PricePerUnit", 21.5D)
         Dim palletId = StockPallet(sysArgs, records, "88" & Now.ToString("MMddHHmmss"), PalletStatus.PalletStatusIndex.Despatched, PackStatus.PackStatusIndex.Despatched)
         PackingLine.Insert(sysArgs, "DespatchPallet", "DespatchId", despatchId, "PalletId", palletId)
         Using cmd = sysArgs.Db.GetSqlStringCommand("INSERT INTO [dbo].[DespatchPack] ([DespatchId], [PackId], [PalletId], [ProductId]) SELECT @DespatchId, [PackID], [PalletID], [ProductID] FROM [dbo].[Pack] WHERE [PalletID] = @PalletId")

@@ -6854,3 +6854,65 @@ SELECT [DespatchID], [OrderID], [EntityAddressId], [PONumber], [POVersion], [Ord
   [UnitPrice], [ProductGSTApplicable]
 FROM [dbo].[vw_B2beEdiExport];
 GO
+-- issue 34 / TrueCommerce ASN (010 TrueCommerceASNExport.ExportASNFile, through DespatchASNExportFactory): a despatch's packs,
+-- one row a pallet, order line, product and packrun with the count (Quantity, QuantityShipped, ofCartonsShipped) and weight of its
+-- packs; shipped to the despatch's delivery address, from the source facility's entity address of that address type, by the local
+-- carrier; UCC128 and EANUCCBillOfLadingNumber are the pallet's number (the export adds the company prefix and check digit).
+-- The export reads every header and order field as text: what no table holds is ''.
+CREATE VIEW [dbo].[vw_TrueCommerceAsnExport] AS
+SELECT d.[DespatchID], o.[OrderID], '856' AS [TransactionType], c.[ExternalCustomerCode] AS [AccountingID], 'N' AS [UseTrueCommerceLabelSolution],
+  ISNULL(tc.[SCAC], '') AS [SCAC], d.[ConsignmentNo] AS [CarrierPro], d.[Truck] AS [CarrierTrailer], d.[DespatchRef] AS [BillofLading],
+  d.[EstimatedArrivalDate] AS [ScheduledDelivery], d.[DespatchDate] AS [ShipDate], ISNULL(de.[EntityName], '') AS [ShipToName],
+  ISNULL(da.[ExternalCode], '') AS [ShipToAccountCode], ISNULL(CONCAT(da.[StreetNumber], ' ', da.[StreetRoad]), '') AS [ShipToAddress-LineOne],
+  ISNULL(da.[Suburb], '') AS [ShipToAddress-LineTwo], ISNULL(da.[Region], '') AS [ShipToState], ISNULL(da.[Region], '') AS [ShipToStateCode],
+  ISNULL(da.[CityTown], '') AS [ShipToCity], ISNULL(da.[PostalCode], '') AS [ShipToZip], ISNULL(da.[Country], '') AS [ShipToCountry],
+  ISNULL(CONCAT(fa.[StreetNumber], ' ', fa.[StreetRoad]), '') AS [ShipFromAddress-LineOne], ISNULL(fa.[Suburb], '') AS [ShipFromAddress-LineTwo],
+  ISNULL(fa.[Region], '') AS [ShipFromState], ISNULL(fa.[Region], '') AS [ShipFromStateCode], ISNULL(fa.[CityTown], '') AS [ShipFromCity],
+  ISNULL(fa.[PostalCode], '') AS [ShipFromZip], ISNULL(fa.[Country], '') AS [ShipFromCountry], ISNULL(tc.[TransportCompanyDescription], '') AS [ShipVia],
+  '' AS [ShipToType], ISNULL(pt.[PalletTypeCode], '') AS [PackagingType], d.[GrossWeight], 'KG' AS [GrossWeightUOM], COUNT(pk.[PackID]) AS [ofCartonsShipped],
+  ISNULL(f.[FacilityDescription], '') AS [ShipFromName], ISNULL(cg.[VendorName], '') AS [Vendor], ISNULL(da.[ExternalCode], '') AS [DCCode],
+  '' AS [TransportationMethod], '' AS [ProductGroup], '' AS [Status], d.[DespatchDate] AS [TimeShipped], pa.[PalletNumber] AS [EANUCCBillOfLadingNumber],
+  '' AS [PaymentMethod], d.[SealNumber], c.[CustomerDescription] AS [BuyingPartyName], c.[CustomerCode] AS [BuyingPartyCode],
+  c.[PhoneNumber] AS [ShipToPhone], ISNULL(f.[Phone], '') AS [ShipFromPhone], c.[PhoneNumber] AS [BuyingPartyPhone],
+  ISNULL(cg.[VendorNumber], '') AS [VendorCode], ISNULL(f.[Phone], '') AS [VendorPhone], '' AS [ShipFromGLN],
+  'Order' AS [RowType], o.[PONumber] AS [PO], o.[OrderDate] AS [PODate], d.[DespatchRef] AS [Invoice], d.[GrossWeight] AS [OrderWeight],
+  ISNULL(de.[EntityName], '') AS [StoreName], ISNULL(da.[ExternalCode], '') AS [StoreNumber], '' AS [Department], '' AS [WalmartDeptNumber],
+  o.[PONumber] AS [PONumberFrom850],
+  pa.[PalletNumber] AS [UCC128], 1 AS [InnerPackPerOuterPack], p.[FruitPerPack] AS [QtyofUPCswithinPack], 'EA' AS [UOMofUPCs],
+  p.[ExternalProductCode] AS [GTIN], p.[ProductCode] AS [VendorPart], ISNULL(cpd.[CustomerProductNumber], p.[ProductCode]) AS [BuyerPart],
+  '' AS [CountryOfOrigin], SUM(pk.[Weight]) AS [NetWeight], COUNT(pk.[PackID]) AS [Quantity], ISNULL(c.[CustomerGroupID], -1) AS [CustomerGroupId],
+  pa.[PalletTypeId], p.[ProductId], ISNULL(ol.[OrderedProductOrderLineId], -1) AS [OrderedProductOrderLineId], 'Item' AS [ItemRowType],
+  ISNULL(ol.[LineNumber], '') AS [Line], p.[ExternalProductBarCode] AS [UPC], p.[ProductDescription] AS [ItemDescription],
+  COUNT(pk.[PackID]) AS [QuantityShipped], ISNULL(u.[OrderUnitTypeCode], 'CA') AS [ItemUOM], ISNULL(ol.[Quantity], 0) AS [OrderedQuantity],
+  ISNULL(ol.[PricePerUnit], 0) AS [UnitPrice], CAST(p.[Weight] AS NVARCHAR(20)) AS [PackSize], 1 AS [InnerPacksperOuterPack],
+  ISNULL(prn.[PackrunCode], '') AS [BatchNumber], MIN(pk.[PackedOnDate]) AS [PackDate], ISNULL(h.[HandlingUnitCode], '') AS [CaseType]
+FROM [dbo].[DespatchPack] dp
+  INNER JOIN [dbo].[Despatch] d ON d.[DespatchID] = dp.[DespatchId]
+  INNER JOIN [dbo].[Pack] pk ON pk.[PackID] = dp.[PackId]
+  INNER JOIN [dbo].[Pallet] pa ON pa.[PalletId] = dp.[PalletId]
+  INNER JOIN [dbo].[Product] p ON p.[ProductId] = pk.[ProductID]
+  INNER JOIN [dbo].[Order] o ON o.[OrderID] = d.[OrderID]
+  INNER JOIN [dbo].[Customer] c ON c.[CustomerID] = o.[CustomerID]
+  LEFT JOIN [dbo].[OrderLine] ol ON ol.[DespatchId] = d.[DespatchID] AND ol.[ProductID] = p.[ProductId]
+  LEFT JOIN [dbo].[OrderUnitType] u ON u.[OrderUnitTypeID] = ol.[OrderUnitTypeID]
+  LEFT JOIN [dbo].[CustomerGroup] cg ON cg.[CustomerGroupID] = c.[CustomerGroupID]
+  LEFT JOIN [dbo].[CustomerGroupProductDefinition] cpd ON cpd.[CustomerGroupId] = c.[CustomerGroupID] AND cpd.[ProductId] = p.[ProductId]
+  LEFT JOIN [dbo].[HandlingUnit] h ON h.[HandlingUnitId] = p.[HandlingUnitId]
+  LEFT JOIN [dbo].[PalletType] pt ON pt.[PalletTypeID] = pa.[PalletTypeId]
+  LEFT JOIN [dbo].[PackJob] j ON j.[PackJobID] = pk.[PackJobID]
+  LEFT JOIN [dbo].[Packrun] prn ON prn.[PackrunId] = j.[PackrunID]
+  LEFT JOIN [dbo].[TransportCompany] tc ON tc.[TransportCompanyId] = d.[LocalTransportCompanyID]
+  LEFT JOIN [dbo].[EntityAddress] da ON da.[EntityAddressId] = d.[EntityAddressID]
+  LEFT JOIN [dbo].[Entity] de ON de.[EntityId] = da.[EntityId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = d.[SourceFacilityId]
+  LEFT JOIN [dbo].[EntityAddress] fa ON fa.[EntityId] = f.[EntityId] AND fa.[EntityAddressTypeId] = da.[EntityAddressTypeId]
+WHERE dp.[DeletedDate] > GETDATE()
+GROUP BY d.[DespatchID], o.[OrderID], c.[ExternalCustomerCode], tc.[SCAC], d.[ConsignmentNo], d.[Truck], d.[DespatchRef], d.[EstimatedArrivalDate],
+  d.[DespatchDate], de.[EntityName], da.[ExternalCode], da.[StreetNumber], da.[StreetRoad], da.[Suburb], da.[Region], da.[CityTown], da.[PostalCode],
+  da.[Country], fa.[StreetNumber], fa.[StreetRoad], fa.[Suburb], fa.[Region], fa.[CityTown], fa.[PostalCode], fa.[Country],
+  tc.[TransportCompanyDescription], pt.[PalletTypeCode], d.[GrossWeight], f.[FacilityDescription], cg.[VendorName], pa.[PalletNumber], d.[SealNumber],
+  c.[CustomerDescription], c.[CustomerCode], c.[PhoneNumber], f.[Phone], cg.[VendorNumber], o.[PONumber], o.[OrderDate], p.[FruitPerPack],
+  p.[ExternalProductCode], p.[ProductCode], cpd.[CustomerProductNumber], c.[CustomerGroupID], pa.[PalletTypeId], p.[ProductId],
+  ol.[OrderedProductOrderLineId], ol.[LineNumber], p.[ExternalProductBarCode], p.[ProductDescription], u.[OrderUnitTypeCode], ol.[Quantity],
+  ol.[PricePerUnit], p.[Weight], prn.[PackrunCode], h.[HandlingUnitCode];
+GO

@@ -1450,6 +1450,7 @@ Partial Public Class DispatchRequestDataSet
         Private columnVesselCode As Global.System.Data.DataColumn
         Private columnVesselDescription As Global.System.Data.DataColumn
         Private columnDeletedDate As Global.System.Data.DataColumn
+        Private Shared columnDeletedDate_defaultValue As Date = Date.Parse("2099-12-31T00:00:00")
         Public Sub New()
             MyBase.New
             Me.TableName = "Vessel"
@@ -1490,6 +1491,7 @@ Partial Public Class DispatchRequestDataSet
             MyBase.Columns.Add(Me.columnVesselDescription)
             Me.columnDeletedDate = New Global.System.Data.DataColumn("DeletedDate", GetType(Date), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnDeletedDate)
+            Me.columnDeletedDate.DefaultValue = CType(VesselDataTable.columnDeletedDate_defaultValue,Date)
         End Sub
         Protected Overrides Function NewRowFromBuilder(ByVal builder As Global.System.Data.DataRowBuilder) As Global.System.Data.DataRow
             Return New VesselRow(builder)

@@ -7,6 +7,7 @@ Imports Torvovia.Interfaces
 ''' </summary>
 Public Class CustomerPaymentMethod
     Inherits TableBusinessClass
+    Implements Interfaces.IFileImportObjectValidator
 
     Public Const DISPLAY_FIELDNAME As String = "CustomerPaymentMethodDescription"
     Public Const ClassNameToText As String = "Customer Payment Method"
@@ -95,6 +96,35 @@ Public Class CustomerPaymentMethod
             .Columns.Add(New DataColumn("ConcurTimeStamp", GetType(Byte())))
         End With
     End Sub
+
+#End Region
+
+#Region " File import "
+
+    Private Property FileImportValidator_ID As Object Implements Interfaces.IFileImportObjectValidator.ID
+        Get
+            Return ID
+        End Get
+        Set(value As Object)
+            ID = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' A customer file names the payment method by its description.
+    ''' </summary>
+    Public Function ValidateRecordForImport(ByRef code As String, parentCode As String, requiredField As Boolean) As IMethodResult Implements Interfaces.IFileImportObjectValidator.ValidateRecordForImport
+        Dim result As IMethodResult = FileImportGenericObjectValidator.ValidateObjectCode(code, requiredField)
+        If result.Result = IMethodResult.MethodResultStatus.ValidationFailed Then
+            result.ErrorMessage = ClassNameAsWords & " is required"
+            Return result
+        End If
+        Dim filter As New FilterArguments
+        filter.SetFilter(TABLE_NAME, "CustomerPaymentMethodDescription", DbType.String, code, "=")
+        Dim opened As IMethodResult = OpenRecordByFilterArguments(filter)
+        If opened.Result <> IMethodResult.MethodResultStatus.Success Then Return New MethodResult(IMethodResult.MethodResultStatus.ValidationError, String.Format("Error opening {2} '{0}'. {1}", code, opened.ErrorMessage, ClassNameAsWords))
+        Return result
+    End Function
 
 #End Region
 

@@ -4165,7 +4165,7 @@ CREATE TABLE [dbo].[SupplierProductPricing] (
 )
 GO
 CREATE TABLE [dbo].[SupplierSpecificBrand] (
-  [SupplierSpecificBrandId] INT NOT NULL PRIMARY KEY, [SupplierId] INT DEFAULT -1, [BrandId] INT DEFAULT -1,
+  [SupplierSpecificBrandId] INT IDENTITY(1,1) NOT NULL PRIMARY KEY, [SupplierId] INT DEFAULT -1, [BrandId] INT DEFAULT -1,
   [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
   [ConcurTimeStamp] ROWVERSION NOT NULL
 )

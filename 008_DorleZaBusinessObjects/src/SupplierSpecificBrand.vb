@@ -7,6 +7,7 @@ Imports Torvovia.Interfaces
 ''' </summary>
 Public Class SupplierSpecificBrand
     Inherits TableBusinessClass
+    Implements Interfaces.IFileImportObjectValidator
 
     Public Const DISPLAY_FIELDNAME As String = "BrandId"
     Public Const ClassNameToText As String = "Supplier Specific Brand"
@@ -96,6 +97,35 @@ Public Class SupplierSpecificBrand
             .Columns.Add(New DataColumn("ConcurTimeStamp", GetType(Byte())))
         End With
     End Sub
+
+#End Region
+
+#Region " File import "
+
+    Private Property FileImportValidator_ID As Object Implements Interfaces.IFileImportObjectValidator.ID
+        Get
+            Return ID
+        End Get
+        Set(value As Object)
+            ID = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' A supplier file names the brand by its brand code; the id taken is the brand's, as the supplier's brand row stores it.
+    ''' </summary>
+    Public Function ValidateRecordForImport(ByRef code As String, parentCode As String, requiredField As Boolean) As IMethodResult Implements Interfaces.IFileImportObjectValidator.ValidateRecordForImport
+        Dim result As IMethodResult = FileImportGenericObjectValidator.ValidateObjectCode(code, requiredField)
+        If result.Result = IMethodResult.MethodResultStatus.ValidationFailed Then
+            result.ErrorMessage = ClassNameAsWords & " is required"
+            Return result
+        End If
+        Dim brand As New DorleZa.DapperObjects.BusinessObjects.Brand(mSysArgs, mDbTransaction)
+        Dim opened As IMethodResult = brand.OpenRecordByBrandCode(code)
+        If opened.Result = IMethodResult.MethodResultStatus.Success Then ID = brand.Model.BrandId
+        If opened.Result <> IMethodResult.MethodResultStatus.Success Then Return New MethodResult(IMethodResult.MethodResultStatus.ValidationError, String.Format("Error opening {2} '{0}'. {1}", code, opened.ErrorMessage, ClassNameAsWords))
+        Return result
+    End Function
 
 #End Region
 

@@ -1469,7 +1469,7 @@ Public Class SupplierSpecificVariety
                 openResult = Nothing
             End If
 
-            Me.ID = varietyObject.ID
+            Me.FileImportID = varietyObject.ID
             ' On success the result from the code check is returned.
             Return methodResult
 

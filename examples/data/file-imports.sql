@@ -1,7 +1,9 @@
 -- The records that the file import examples' files name beside master.sql's, made by
 -- RequestAndFileImportExamples.FileImportRecords on a catalog without freight code TRAYFC: the entity, address
--- and payment lookups of the customer and supplier files (customer class and supplier class NI are accounting
--- branches), the product file's colour, picking method, pack type, brand, product group and freight code, and for
+-- and payment lookups of the customer and supplier files, the accounting branches of each file (customer class
+-- RETAIL, supplier class GROWER, product account 4000 and sub account 10), the product file's colour, picking method, pack type, brand, product group, freight code and the
+-- records of its other code columns (order size and variety, growing method, label type, fruit label, item brand,
+-- country of origin, EDI reporting unit, packaging material set), and for
 -- the despatch cost file FreshCo's order FC3001 with despatch FC3001/01; APL-80 is ordered by the pack (the unit
 -- that a dispatch request's order line takes from its product).
 -- One statement per GO.
@@ -17,7 +19,13 @@ INSERT INTO [dbo].[EntityAddressType] ([EntityAddressTypeDescription]) VALUES ('
 GO
 INSERT INTO [dbo].[PaymentTerms] ([PaymentTermsCode], [PaymentTermsText], [NumberOfDays], [FromEndOfMonth]) VALUES ('20M', '20th of the month following', 20, 1)
 GO
-INSERT INTO [dbo].[AccountingBranch] ([AccountingBranchCode], [AccountingBranchDescription]) VALUES ('NI', 'North Island')
+INSERT INTO [dbo].[AccountingBranch] ([AccountingBranchCode], [AccountingBranchDescription], [AccountingCodeTypeId]) VALUES ('RETAIL', 'Retail customers', 4)
+GO
+INSERT INTO [dbo].[AccountingBranch] ([AccountingBranchCode], [AccountingBranchDescription], [AccountingCodeTypeId]) VALUES ('GROWER', 'Contract growers', 5)
+GO
+INSERT INTO [dbo].[AccountingBranch] ([AccountingBranchCode], [AccountingBranchDescription], [AccountingCodeTypeId]) VALUES ('4000', 'Fruit sales', 1)
+GO
+INSERT INTO [dbo].[AccountingBranch] ([AccountingBranchCode], [AccountingBranchDescription], [AccountingCodeTypeId]) VALUES ('10', 'Export apples', 2)
 GO
 INSERT INTO [dbo].[CustomerPaymentMethod] ([CustomerPaymentMethodId], [CustomerPaymentMethodDescription]) VALUES (1, 'Account')
 GO
@@ -35,6 +43,24 @@ GO
 INSERT INTO [dbo].[Brand] ([BrandCode], [BrandDescription]) VALUES ('DZ', 'DorleZa Fresh')
 GO
 INSERT INTO [dbo].[ProductGroup] ([ProductGroupCode], [ProductGroupDescription]) VALUES ('APLEXP', 'Export apples')
+GO
+INSERT INTO [dbo].[OrderSize] ([OrderSizeCode], [OrderSizeDescription]) VALUES ('80', 'Count 80')
+GO
+INSERT INTO [dbo].[OrderVariety] ([OrderVarietyCode], [OrderVarietyDescription]) VALUES ('RG', 'Royal Gala')
+GO
+INSERT INTO [dbo].[GrowingMethod] ([Code], [Description]) VALUES ('CONV', 'Conventional')
+GO
+INSERT INTO [dbo].[LabelType] ([LabelTypeDescription]) VALUES ('Standard')
+GO
+INSERT INTO [dbo].[FruitLabel] ([FruitLabelCode], [FruitLabelDescription], [PLU]) VALUES ('RG', 'Royal Gala sticker', '4173')
+GO
+INSERT INTO [dbo].[ItemBrand] ([ItemBrandCode], [ItemBrandDescription]) VALUES ('DZ', 'DorleZa Fresh')
+GO
+INSERT INTO [dbo].[CountryOfOrigin] ([CountryOfOriginCode], [CountryOfOriginDescription]) VALUES ('NZ', 'New Zealand')
+GO
+INSERT INTO [dbo].[EdiReportingUnit] ([EdiReportingDescription]) VALUES ('Carton')
+GO
+INSERT INTO [dbo].[PackagingMaterialSet] ([PackagingMaterialSetCode], [PackagingMaterialSetDescription]) VALUES ('TRAYSET', 'Tray and liner')
 GO
 INSERT INTO [dbo].[Order] ([CustomerID], [OrderTypeID], [OrderNumber], [PONumber], [OrderDate], [RequiredDate])
 SELECT [CustomerID], 1, 'FC3001', 'PO4410', '20261208', '20261211' FROM [dbo].[Customer] WHERE [CustomerCode] = 'FRESHCO'

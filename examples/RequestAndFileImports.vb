@@ -14,8 +14,9 @@ Public Module RequestAndFileImportExamples
     ''' made into a DispatchRequestDataSet by DataImportHelper.CreateDataSetFromJson, then DispatchRequestImporter's
     ''' ProcessImport into orders, their despatch from the facility and their lines, with carrier FRT1 (master.sql) as
     ''' the default transport company of the settings. Each request's delivery address
-    ''' code is given to a despatch address of its customer when no address has it (as the GardeLin sync gives it).
-    ''' Prints the orders written.
+    ''' code is given to a despatch address of its customer when no address has it (as the GardeLin sync gives it), and
+    ''' each pallet a request allocates is made in store in the facility (four packs of the request's first product)
+    ''' when missing. Prints the orders written, their lines, despatch and the pallets on it.
     ''' </summary>
     Public Function DispatchRequestImport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
         FileImportRecords(sysArgs, args(0))
@@ -37,6 +38,21 @@ Public Module RequestAndFileImportExamples
             address.SaveRecord().ThrowIfError()
         Next
 
+        For Each palletNumber In requests.Where(Function(r) r.UsePalletAllocation).SelectMany(Function(r) r.DispatchRequestPallets).Select(Function(p) p.PalletNumber)
+            Dim pallet As Pallet = ExampleRecords.PalletInStore(sysArgs, palletNumber, CInt(site.ID))
+            If pallet.ProductId > 0 Then Continue For
+            Dim product As New Product(sysArgs)
+            product.OpenRecordByProductCode(requests.First().DispatchRequestLines.First().Product.Code).ThrowIfError()
+            For i As Integer = 1 To 4
+                Dim pack As New Pack(sysArgs) With {.LookupField = palletNumber & i.ToString("00"), .PalletId = CInt(pallet.ID), .FacilityId = CInt(site.ID),
+                    .ProductId = CInt(product.ID), .PackedOnDate = DateTime.Today, .BestBeforeDate = DateTime.Today.AddDays(30), .PackStatusId = PackStatus.PackStatusIndex.Instore}
+                pack.SaveRecord().ThrowIfError()
+            Next
+            pallet.ProductId = CInt(product.ID)
+            pallet.PalletStatusId = PalletStatus.PalletStatusIndex.Instore
+            pallet.SaveRecord().ThrowIfError()
+        Next
+
         Dim importer As New DispatchRequestImporter(sysArgs)
         AddHandler importer.MessageChanged, Sub(message) Console.WriteLine(message)
         Dim result As IMethodResult = importer.ProcessImport(DataImportHelper.CreateDataSetFromJson(requests), site)
@@ -47,7 +63,8 @@ Public Module RequestAndFileImportExamples
             Console.WriteLine($"order {order.OrderNumber} version {order.VersionNo} for {order.Customer.CustomerCode}, PO {order.PoNumber}, market {order.MarketId}, vessel {order.VesselId} voyage {order.Voyage}: " &
                               String.Join(", ", order.OrderLines.Select(Function(line) $"line {line.LineNumber} {line.Product.ProductCode} x {line.Quantity} at {line.PricePerUnit}")))
             For Each despatch In order.Despatches
-                Console.WriteLine($"  despatch {despatch.DespatchRef} on {despatch.DespatchDate:yyyy-MM-dd} from facility {despatch.SourceFacilityId} to address {despatch.EntityAddressId}")
+                Console.WriteLine($"  despatch {despatch.DespatchRef} on {despatch.DespatchDate:yyyy-MM-dd} from facility {despatch.SourceFacilityId} to address {despatch.EntityAddressId}, " &
+                                  "pallets " & String.Join(" ", despatch.GetPalletsOnDespatchIncludingAllocated().AsEnumerable().Select(Function(r) r("PalletNumber"))))
             Next
         Next
         Return If(result.IsSuccessful, 0, 1)

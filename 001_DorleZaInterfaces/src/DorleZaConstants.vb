@@ -506,8 +506,8 @@ Public Class DorleZaConstants
         ProcessingLineSerialProduction = 324
         ProcessPackaging = 325
         ProcessReworks = ReworkPack
-        ProduceDespatch = 327
-        ProduceDespatchCancel = 328
+        ProduceDespatch = DESPALL
+        ProduceDespatchCancel = DespatchDeallocate
         ProductReceipt = 329
         ptPackagingMaterialReceipt = 330
         Re_Activate_Pack = 331

@@ -5654,6 +5654,15 @@ BEGIN
   WHERE [PalletId] = @PalletId AND [WrittenOff] = 1
 END
 GO
+-- issue 35 / GardeLin dispatch request import (011 DispatchRequestPalletImport: Despatch.GetPalletsOnDespatchIncludingAllocated):
+-- the pallets a despatch holds, despatched (a DespatchPack row) or allocated (a DespatchAllocatePack row), one row a pallet.
+CREATE VIEW [dbo].[vw_PalletsDespatchedAndAllocated] AS
+SELECT DISTINCT p.DespatchID, p.PalletId, Pallet.PalletNumber
+FROM (SELECT DespatchPack.DespatchId AS DespatchID, DespatchPack.PalletId FROM [dbo].[DespatchPack] WHERE DespatchPack.DeletedDate > GETDATE()
+      UNION SELECT DespatchAllocatePack.DespatchID, DespatchAllocatePack.PalletId FROM [dbo].[DespatchAllocatePack]
+      WHERE DespatchAllocatePack.DeletedDate > GETDATE()) p
+  INNER JOIN [dbo].[Pallet] ON p.PalletId = Pallet.PalletId;
+GO
 -- issue 19 / despatch (the data service's GetDespatchDetails, GetDespatchDetailsLoose, DespatchPallet and UndespatchPallet:
 -- Despatch.GetPalletDetails): a despatch's packs with their pallet, product, despatched order line, order and grower
 CREATE VIEW [dbo].[vw_DespatchPackPalletSummary] AS

@@ -285,7 +285,7 @@ Partial Public Class TransactionManager
                     ' catch a PalletTypeRework failure.
                     If Not Process_PalletTypeRework(processObjects, errMsg) Then Throw New ApplicationException(errMsg)
                 Case TransTypeIndex.DESPATCHPALLETTRAY,
-                    TransTypeIndex.DESPATCHPALLETCASUAL
+                    TransTypeIndex.DESPATCHPALLETCASUAL, TransTypeIndex.DESPALL, TransTypeIndex.DespatchDeallocate
                     If Not Process_PalletDespatchAllocate(processObjects, errMsg) Then Throw New ArgumentException(errMsg)
                 Case TransTypeIndex.ALLOCATEPALLET_PACKRUN_TRAYED,
                     TransTypeIndex.ALLOCATEPALLET_PACKRUN_BULK

@@ -35,7 +35,7 @@ Public Class RequestAndFileImportTests
     End Sub
 
     <Fact>
-    Public Sub DispatchRequestsBecomeAnOrderWithItsLineAndTheFacilitysDespatchAndAnUnknownProductWritesNothing()
+    Public Sub DispatchRequestsBecomeAnOrderWithItsLineAndTheFacilitysDespatchOfTheAllocatedPalletAndAnUnknownProductWritesNothing()
         Assert.Equal(0, RequestAndFileImportExamples.DispatchRequestImport(_sysArgs, {DataFile("dispatch-requests.json"), "PH1"}))
 
         Dim order As New Order(_sysArgs)
@@ -51,6 +51,9 @@ Public Class RequestAndFileImportTests
         Dim site As New Facility(_sysArgs)
         site.OpenRecordByFacilityCode("PH1").ThrowIfError()
         Assert.Equal($"DR5001/01 {site.ID} FRESHCO-DC", $"{despatch.DespatchRef} {despatch.SourceFacilityId} {despatch.EntityAddress.GardeLinCode}")
+        ' The request's pallet is allocated to the despatch, its four packs to the request's order line.
+        Assert.Equal({"880000301"}, despatch.GetPalletsOnDespatchIncludingAllocated().AsEnumerable().Select(Function(r) CStr(r("PalletNumber"))))
+        Assert.Equal($"4 {line.ID}", Lookup("SELECT CAST(COUNT(*) AS VARCHAR(5)) + ' ' + CAST(MAX(DespatchedOrderLineId) AS VARCHAR(10)) FROM DespatchAllocatePack WHERE DespatchID = @id", CInt(despatch.ID)))
 
         ' A request whose line names a product that does not exist is refused whole: its order is rolled back too.
         Dim requests = JsonConvert.DeserializeObject(Of List(Of DispatchRequestJson))(File.ReadAllText(DataFile("dispatch-requests.json")))

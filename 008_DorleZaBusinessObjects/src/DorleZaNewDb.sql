@@ -6722,3 +6722,120 @@ FROM [dbo].[PackToSubProduct] ps
   INNER JOIN [dbo].[Product] p ON p.[ProductId] = ps.[ProductId]
 WHERE ps.[DeletedDate] > GETDATE();
 GO
+-- issue 36 / 003 pay-run snapshot (PaymentCreator.CreatePaymentSnapshot through PaymentPricingDataProvider.FetchPricingDataSource,
+-- vw_PaymentPricingReceived.FetchReceivedForPayments): one row a pack received on an inwards receipt, with its payment account (the
+-- pack's) and group, its planting's grower, module, variety, sub-variety, produce and season, the receipt and its pallet's pick type;
+-- ReceivedTce the product's TCE, ReceivedUnits 1, ReceivedWeight the pack's weight; PaymentNote, IsBin and DefaultRate, which no
+-- table holds, '', 0 and 0.
+CREATE VIEW [dbo].[vw_PaymentPricingReceived] AS
+SELECT SupplierModule.SupplierId, Supplier.SupplierCode, Supplier.SupplierDescription, '' AS PaymentNote, Pack.PlantingID AS PlantingId,
+  Planting.PlantingCode, Planting.VarietyId, Variety.VarietyCode, Variety.VarietyDescription, Planting.SubVarietyId, SubVariety.SubVarietyCode,
+  SubVariety.SubVarietyDescription, Product.TCE AS ReceivedTce, PaymentAccount.PaymentGroupId, PaymentGroup.PaymentGroupCode,
+  PaymentGroup.PaymentGroupDescription, Planting.SupplierModuleId, SupplierModule.SupplierModuleCode, SupplierModule.SupplierModuleDescription,
+  Planting.SeasonId AS PlantingSeasonId, Pack.PaymentAccountId, Planting.ProduceId, Produce.ProduceCode, Produce.ProduceDescription,
+  InwardsReceiptPack.InwardsReceiptId, InwardsReceipt.InwardsReceiptNumber, InwardsReceipt.ReceiptedDate, Pallet.PickTypeId,
+  PickType.PickTypeCode, PickType.PickTypeDescription, 1 AS ReceivedUnits, 0 AS IsBin, 0 AS DefaultRate, Pack.Weight AS ReceivedWeight,
+  PaymentAccount.IncludeInwardsReceipts, PickType.PickTypeCode AS IRPickTypeCode
+FROM [dbo].[InwardsReceiptPack]
+  INNER JOIN [dbo].[Pack] ON Pack.PackID = InwardsReceiptPack.PackId
+  INNER JOIN [dbo].[InwardsReceipt] ON InwardsReceipt.InwardsReceiptId = InwardsReceiptPack.InwardsReceiptId
+  INNER JOIN [dbo].[PaymentAccount] ON PaymentAccount.PaymentAccountId = Pack.PaymentAccountId
+  INNER JOIN [dbo].[PaymentGroup] ON PaymentGroup.PaymentGroupId = PaymentAccount.PaymentGroupId
+  INNER JOIN [dbo].[Planting] ON Planting.PlantingId = Pack.PlantingID
+  LEFT JOIN [dbo].[SupplierModule] ON SupplierModule.SupplierModuleId = Planting.SupplierModuleId
+  LEFT JOIN [dbo].[Supplier] ON Supplier.SupplierId = SupplierModule.SupplierId
+  LEFT JOIN [dbo].[Variety] ON Variety.VarietyId = Planting.VarietyId
+  LEFT JOIN [dbo].[SubVariety] ON SubVariety.SubVarietyId = Planting.SubVarietyId
+  LEFT JOIN [dbo].[Produce] ON Produce.ProduceId = Planting.ProduceId
+  LEFT JOIN [dbo].[Product] ON Product.ProductId = Pack.ProductID
+  LEFT JOIN [dbo].[Pallet] ON Pallet.PalletId = Pack.PalletID
+  LEFT JOIN [dbo].[PickType] ON PickType.PickTypeId = Pallet.PickTypeId;
+GO
+-- issue 36 / 003 pay-run snapshot (FetchPricingDataSource, vw_PaymentPricingSales.GetSalesForPricing): one row a despatch product
+-- summary (014's profit and loss), sold for its payment account: SalesTotal, SalesActual and GrossSales its quantity at its sale unit
+-- price, SoldTce its quantity at the product's TCE, SoldWeight its weight, the planting its batch's, the freight charge type its
+-- despatch's (-1 without one); the despatch, payment account, credit and debit costs, which these rows do not carry, 0.
+CREATE VIEW [dbo].[vw_PaymentPricingSales] AS
+SELECT dps.Quantity * dps.SaleUnitPrice AS GrossSales, dps.Quantity * dps.SaleUnitPrice AS SalesActual,
+  dps.Quantity * dps.SaleUnitPrice AS SalesTotal, dps.Quantity * Product.TCE AS SoldTce, dps.Quantity, dps.InwardsProductQuantity,
+  dps.PaymentAccountId, 0 AS TotalDespatchCosts, 0 AS TotalPaymentAccountCosts, 0 AS PaidTotalPaymentAccountCosts, 0 AS PaidTotalDespatchCosts,
+  0 AS TotalCreditCosts, 0 AS PaidTotalCreditCosts, 0 AS TotalDebitCosts, 0 AS PaidTotalDebitCosts, Batch.PlantingId,
+  Planting.SeasonId AS PlantingSeasonId, SupplierModule.SupplierId, Planting.SubVarietyId, Planting.ProduceId, Planting.VarietyId,
+  PaymentAccount.PaymentGroupId, ISNULL(FreightCharge.FreightChargeTypeId, -1) AS FreightChargeTypeId, dps.InwardsReceiptId, dps.ProductId,
+  InwardsReceipt.ReceiptedDate, dps.Weight AS SoldWeight, dps.PickTypeId, dps.DespatchID AS DespatchId, dps.HarvestDate, dps.PackedOnDate
+FROM [dbo].[DespatchProductSummary] dps
+  INNER JOIN [dbo].[PaymentAccount] ON PaymentAccount.PaymentAccountId = dps.PaymentAccountId
+  INNER JOIN [dbo].[Product] ON Product.ProductId = dps.ProductId
+  LEFT JOIN [dbo].[Batch] ON Batch.BatchId = dps.InwardsBatchId
+  LEFT JOIN [dbo].[Planting] ON Planting.PlantingId = Batch.PlantingId
+  LEFT JOIN [dbo].[SupplierModule] ON SupplierModule.SupplierModuleId = Planting.SupplierModuleId
+  LEFT JOIN [dbo].[InwardsReceipt] ON InwardsReceipt.InwardsReceiptId = dps.InwardsReceiptId
+  LEFT JOIN [dbo].[Despatch] ON Despatch.DespatchID = dps.DespatchID
+  LEFT JOIN [dbo].[FreightCharge] ON FreightCharge.FreightChargeId = Despatch.FreightChargeId;
+GO
+-- issue 36 / 003 pay-run snapshot (FetchPricingDataSource, PaymentPricingDataProvider.FetchPaymentAccountSubsidies): one row a
+-- payment account's subsidy, with its grower, module and planting; SalesTotal and TotalSubsidies its amount, ReceiptedDate the day
+-- it was entered.
+CREATE VIEW [dbo].[vw_PaymentPricingSubsidies] AS
+SELECT pas.PaymentAccountId, pas.SupplierId, pas.SupplierModuleId, pas.PlantingId, pas.Amount AS SalesTotal, Planting.PlantingCode,
+  SupplierModule.SupplierModuleCode, SupplierModule.SupplierModuleDescription, Supplier.SupplierCode, Supplier.SupplierDescription,
+  Planting.SubVarietyId, SubVariety.SubVarietyCode, SubVariety.SubVarietyDescription, Planting.VarietyId, Variety.VarietyCode,
+  Variety.VarietyDescription, Planting.ProduceId, Produce.ProduceCode, Produce.ProduceDescription, pas.Amount AS TotalSubsidies,
+  Planting.SeasonId AS PlantingSeasonId, PaymentAccount.PaymentGroupId, pas.CreatedDateTime AS ReceiptedDate, pas.SubsidyId
+FROM [dbo].[PaymentAccountSubsidy] pas
+  INNER JOIN [dbo].[PaymentAccount] ON PaymentAccount.PaymentAccountId = pas.PaymentAccountId
+  LEFT JOIN [dbo].[Planting] ON Planting.PlantingId = pas.PlantingId
+  LEFT JOIN [dbo].[SupplierModule] ON SupplierModule.SupplierModuleId = pas.SupplierModuleId
+  LEFT JOIN [dbo].[Supplier] ON Supplier.SupplierId = pas.SupplierId
+  LEFT JOIN [dbo].[Variety] ON Variety.VarietyId = Planting.VarietyId
+  LEFT JOIN [dbo].[SubVariety] ON SubVariety.SubVarietyId = Planting.SubVarietyId
+  LEFT JOIN [dbo].[Produce] ON Produce.ProduceId = Planting.ProduceId
+WHERE pas.DeletedDate > GETDATE();
+GO
+-- issue 36 / 007 manual pool assignment (PaymentPoolProductAssignment.AssignProductToPool, and PaymentPoolDataFactory's pool data):
+-- one row a pack with the characteristics a pool selects by: its product's, its grower's (its planting's supplier: growing region,
+-- payment flags), its batch's payment run (PaymentRunId) and its packrun's (PackrunPaymentRunId), the despatch it went on with its
+-- order's customer, the pool it is in; Quantity 1, Tce the product's; InternalSalesPackrunId the packrun its pallet was tipped into.
+CREATE VIEW [dbo].[vw_PaymentPoolProduct] AS
+SELECT Batch.PaymentRunId, Pack.PackID, Pack.ProductID AS ProductId, Product.ProduceId, Product.VarietyId, Supplier.GrowingRegionId,
+  PackJob.PackrunID AS PackrunId, SupplierModule.SupplierId, Planting.SupplierModuleId, Product.GradeId, Product.HandlingUnitId,
+  Product.ProductSizeId, Product.ProductCode, Product.ProductDescription, Pack.HarvestDate, Pack.PackNumber, Produce.ProduceCode,
+  Produce.ProduceDescription, Variety.VarietyCode, Variety.VarietyDescription, GrowingRegion.GrowingRegionCode,
+  GrowingRegion.GrowingRegionDescription, Supplier.SupplierCode, Supplier.SupplierDescription, SupplierModule.SupplierModuleCode,
+  SupplierModule.SupplierModuleDescription, Grade.GradeCode, Grade.GradeDescription, Product.FruitPerPack, ProductSize.ProductSizeCode,
+  ProductSize.ProductSizeDescription, HandlingUnit.HandlingUnitCode, HandlingUnit.HandlingUnitDescription, Pack.Weight, Product.TCE,
+  1 AS Quantity, Supplier.PackingChargeApplicable, PaymentRun.PaymentRunNumber, Supplier.GrowerPaymentApplicable, Pack.PalletID AS PalletId,
+  Packrun.PaymentRunID AS PackrunPaymentRunId, PackrunPaymentRun.PaymentRunNumber AS PackrunPaymentRunNumber, Product.PackTypeId,
+  Product.ProductGroupID, ProductGroup.ProductGroupDescription, Pallet.TippedPackrunId AS InternalSalesPackrunId, Pack.PackedOnDate,
+  Pack.WriteOffValue, Produce.PaymentMethodID, Packrun.StartDateTime AS PackrunDate, Product.BrandID, [Order].CustomerID,
+  Pack.PaymentPoolId, Pack.PoolManuallyAssigned, Despatch.DespatchDate, PaymentPool.PaymentPoolCode, PaymentRun.PaymentRunStatusID,
+  PaymentPool.PaymentPoolColour, Despatch.DespatchID, Despatch.DespatchRef
+FROM [dbo].[Pack]
+  INNER JOIN [dbo].[Product] ON Product.ProductId = Pack.ProductID
+  LEFT JOIN [dbo].[Produce] ON Produce.ProduceId = Product.ProduceId
+  LEFT JOIN [dbo].[Variety] ON Variety.VarietyId = Product.VarietyId
+  LEFT JOIN [dbo].[Grade] ON Grade.GradeId = Product.GradeId
+  LEFT JOIN [dbo].[ProductSize] ON ProductSize.ProductSizeId = Product.ProductSizeId
+  LEFT JOIN [dbo].[HandlingUnit] ON HandlingUnit.HandlingUnitId = Product.HandlingUnitId
+  LEFT JOIN [dbo].[ProductGroup] ON ProductGroup.ProductGroupID = Product.ProductGroupID
+  LEFT JOIN [dbo].[Planting] ON Planting.PlantingId = Pack.PlantingID
+  LEFT JOIN [dbo].[SupplierModule] ON SupplierModule.SupplierModuleId = Planting.SupplierModuleId
+  LEFT JOIN [dbo].[Supplier] ON Supplier.SupplierId = SupplierModule.SupplierId
+  LEFT JOIN [dbo].[GrowingRegion] ON GrowingRegion.GrowingRegionId = Supplier.GrowingRegionId
+  LEFT JOIN [dbo].[Batch] ON Batch.BatchId = Pack.BatchId
+  LEFT JOIN [dbo].[PaymentRun] ON PaymentRun.PaymentRunID = Batch.PaymentRunId
+  LEFT JOIN [dbo].[PackJob] ON PackJob.PackJobID = Pack.PackJobID
+  LEFT JOIN [dbo].[Packrun] ON Packrun.PackrunId = PackJob.PackrunID
+  LEFT JOIN [dbo].[PaymentRun] PackrunPaymentRun ON PackrunPaymentRun.PaymentRunID = Packrun.PaymentRunID
+  LEFT JOIN [dbo].[Pallet] ON Pallet.PalletId = Pack.PalletID
+  LEFT JOIN [dbo].[DespatchPack] ON DespatchPack.PackId = Pack.PackID
+  LEFT JOIN [dbo].[Despatch] ON Despatch.DespatchID = DespatchPack.DespatchId
+  LEFT JOIN [dbo].[Order] ON [Order].OrderID = Despatch.OrderID
+  LEFT JOIN [dbo].[PaymentPool] ON PaymentPool.PaymentPoolId = Pack.PaymentPoolId
+WHERE Pack.DeletedDate > GETDATE();
+GO
+-- issue 36 / 007 manual pool assignment (AssignProductToPool's internal sales, PaymentPoolDataFactory.AddInternalSalesData): the
+-- pool's packs sold internally, those on pallets tipped into another packrun.
+CREATE VIEW [dbo].[vw_PaymentPoolInternalSales] AS
+SELECT * FROM [dbo].[vw_PaymentPoolProduct] WHERE InternalSalesPackrunId > 0;
+GO

@@ -282,10 +282,12 @@ Public Module RadExtensions
 
 #Region " DataTable and DataRow extensions "
     ''' <summary>
-    ''' Adds a column of type T whose value in the rows already there, and in new rows, is defaultValue.
+    ''' Adds a column of type T whose value in the rows already there, and in new rows, is defaultValue; a column of
+    ''' that name already there is kept as it is.
     ''' </summary>
     <Extension()>
     Public Function AddColumn(Of T)(table As DataTable, columnName As String, defaultValue As T) As DataColumn
+        If table.Columns.Contains(columnName) Then Return table.Columns(columnName)
         Dim column As New DataColumn(columnName, If(Nullable.GetUnderlyingType(GetType(T)), GetType(T))) With {.DefaultValue = defaultValue}
         table.Columns.Add(column)
         Return column

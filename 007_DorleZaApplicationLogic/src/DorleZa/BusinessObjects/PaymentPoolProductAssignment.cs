@@ -111,7 +111,7 @@ namespace DorleZa.BusinessObjects
 
             var strWhere = Data.CreateWhereFromArrayList(filterArgs);
             var strSQL = "UPDATE Pack SET PaymentPoolId = -1";
-            using (var cmd = Data.CreateCommand(_sysArgs, _trans, filterArgs, strSQL, strWhere))
+            using (var cmd = Data.CreateCommand(_sysArgs, _trans, filterArgs, strSQL, strWhere, "", ""))
             {
                 Data.ExecuteNonQuery(_sysArgs, _trans, cmd);
             }

@@ -1,8 +1,8 @@
 // Stands in for MYOB Advanced's REST service as 005's MyobAdvancedRestService calls it: sign-in and sign-out
 // (/entity/auth/login, /entity/auth/logout, a session cookie), and the records under
 // /entity/default/{version}/{Entity}: PUT keeps a record by its key field (a later PUT with the same key merges
-// into it), GET serves one back by key or lists them all, POST BusinessAccount/ConvertBusinessAccountToVendor
-// makes a Vendor of a kept business account. Every record call needs a signed-in session.
+// into it), GET serves one back by key or lists them all, DELETE removes one by key (and its file), POST
+// BusinessAccount/ConvertBusinessAccountToVendor makes a Vendor of a kept business account. Every record call needs a signed-in session.
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -148,6 +148,19 @@ namespace MyobAdvancedStandIn
                 reply = found.ToString(Formatting.None);
                 return 200;
             }
+            if (r.Method == "DELETE" && parts.Length == 5)
+            {
+                var key = Uri.UnescapeDataString(parts[4]);
+                bool removed;
+                lock (_records) removed = _records.TryGetValue(entity, out var d) && d.Remove(key);
+                if (!removed)
+                {
+                    reply = new JObject { ["message"] = "No entity satisfies the condition." }.ToString(Formatting.None);
+                    return 404;
+                }
+                if (_dataDir != null) File.Delete(FilePath(entity, key));
+                return 204;
+            }
             if (r.Method == "POST" && parts.Length == 5 && entity.Equals("BusinessAccount", StringComparison.OrdinalIgnoreCase) && parts[4].Equals("ConvertBusinessAccountToVendor", StringComparison.OrdinalIgnoreCase))
             {
                 var key = (string)JObject.Parse(r.Body).SelectToken("entity.BusinessAccountID.value");
@@ -188,14 +201,16 @@ namespace MyobAdvancedStandIn
             }
             if (_dataDir != null)
             {
-                var dir = Path.Combine(_dataDir, entity);
-                Directory.CreateDirectory(dir);
-                var name = string.Concat(key.Select(c => Path.GetInvalidFileNameChars().Contains(c) ? '_' : c));
-                File.WriteAllText(Path.Combine(dir, name + ".json"), kept.ToString(Formatting.Indented));
+                Directory.CreateDirectory(Path.Combine(_dataDir, entity));
+                File.WriteAllText(FilePath(entity, key), kept.ToString(Formatting.Indented));
             }
             reply = kept.ToString(Formatting.None);
             return 200;
         }
+
+        /// <summary>The file a kept record is written to: {Entity}/{key}.json in the data folder.</summary>
+        string FilePath(string entity, string key) =>
+            Path.Combine(_dataDir, entity, string.Concat(key.Select(c => Path.GetInvalidFileNameChars().Contains(c) ? '_' : c)) + ".json");
 
         public void Dispose() => _listener.Close();
     }

@@ -55,7 +55,7 @@ Public Module Payments
     End Function
 
     ''' <summary>A pay run and its received payment of the group, as the pay run screen adds them.</summary>
-    Friend Function NewPayment(ByVal sysArgs As ISystemArguments, ByVal payRunNumber As String, ByVal groupId As Integer, ByVal paymentDate As Date) As PaymentAccountPayment
+    Public Function NewPayment(ByVal sysArgs As ISystemArguments, ByVal payRunNumber As String, ByVal groupId As Integer, ByVal paymentDate As Date) As PaymentAccountPayment
         Dim payRun As New PaymentRun(sysArgs) With {.PaymentRunNumber = payRunNumber}
         payRun.SaveRecord().ThrowIfError()
         Dim pap As New PaymentAccountPayment(sysArgs)

@@ -45,23 +45,8 @@ Public Module PaymentsAndSummaries
         Dim stamp As String = Now.ToString("MMddHHmmss")
         Dim grower = GrowerReceipt(sysArgs, stamp)
         Dim first = Payments.NewPayment(sysArgs, "A" & stamp.Substring(3), grower.GroupId, Today)
-        Torvovia.Core.Util.WrapActionInTransaction(sysArgs,
-            Function(tx As DbTransaction)
-                Dim pricingArgs As New vw_PaymentPricingReceived.FilterArguments()
-                pricingArgs.PaymentGroupId = grower.GroupId
-                Dim pricing = New PaymentPricingDataProvider(sysArgs, tx, CInt(first.ID)).FetchPricingDataSource(pricingArgs)
-                Return PaymentCreator.CreatePaymentUsingTransaction(sysArgs, tx, first, pricing)
-            End Function, False).ThrowIfError()
-
-        ' The receipt corrected: its packs now stand on another receipt, so the first payment's lines are outdated.
-        Dim otherReceiptId = PackingLine.Insert(sysArgs, "InwardsReceipt", "InwardsReceiptNumber", "C" & stamp, "InwardsReceiptTypeId", 2)
-        Using cmd = sysArgs.Db.GetSqlStringCommand("UPDATE InwardsReceiptPack SET InwardsReceiptId = @NewId WHERE InwardsReceiptId = @OldId")
-            sysArgs.Db.AddInParameter(cmd, "NewId", DbType.Int32, otherReceiptId)
-            sysArgs.Db.AddInParameter(cmd, "OldId", DbType.Int32, grower.ReceiptId)
-            sysArgs.Db.ExecuteNonQuery(cmd)
-        End Using
-        Dim second = Payments.NewPayment(sysArgs, "B" & stamp.Substring(3), grower.GroupId, Today.AddDays(1))
-        Torvovia.Core.Util.WrapActionInTransaction(sysArgs, Function(tx As DbTransaction) PaymentCreator.ReversePaymentInvoiceLines(sysArgs, tx, second), False).ThrowIfError()
+        PricedPayment(sysArgs, first)
+        Dim second = ReversingPayment(sysArgs, grower, stamp)
         WriteInvoiceLines(sysArgs, "payment " & first.ID & ", reversed", CInt(first.ID))
         WriteInvoiceLines(sysArgs, "payment " & second.ID & ", reversing it", CInt(second.ID))
 
@@ -76,8 +61,35 @@ Public Module PaymentsAndSummaries
         Return 0
     End Function
 
+    ''' <summary>A pay run's payment's lines from the payment screen's pricing data source for its group.</summary>
+    Public Sub PricedPayment(ByVal sysArgs As ISystemArguments, ByVal payment As PaymentAccountPayment)
+        Torvovia.Core.Util.WrapActionInTransaction(sysArgs,
+            Function(tx As DbTransaction)
+                Dim pricingArgs As New vw_PaymentPricingReceived.FilterArguments()
+                pricingArgs.PaymentGroupId = payment.PaymentGroupId
+                Dim pricing = New PaymentPricingDataProvider(sysArgs, tx, CInt(payment.ID)).FetchPricingDataSource(pricingArgs)
+                Return PaymentCreator.CreatePaymentUsingTransaction(sysArgs, tx, payment, pricing)
+            End Function, False).ThrowIfError()
+    End Sub
+
+    ''' <summary>
+    ''' The grower's receipt corrected (its packs now stand on another receipt, so the lines paid for it are outdated), and the
+    ''' group's payment in the next pay run, a day later, reversing them.
+    ''' </summary>
+    Public Function ReversingPayment(ByVal sysArgs As ISystemArguments, ByVal grower As Grower, ByVal stamp As String) As PaymentAccountPayment
+        Dim otherReceiptId = PackingLine.Insert(sysArgs, "InwardsReceipt", "InwardsReceiptNumber", "C" & stamp, "InwardsReceiptTypeId", 2)
+        Using cmd = sysArgs.Db.GetSqlStringCommand("UPDATE InwardsReceiptPack SET InwardsReceiptId = @NewId WHERE InwardsReceiptId = @OldId")
+            sysArgs.Db.AddInParameter(cmd, "NewId", DbType.Int32, otherReceiptId)
+            sysArgs.Db.AddInParameter(cmd, "OldId", DbType.Int32, grower.ReceiptId)
+            sysArgs.Db.ExecuteNonQuery(cmd)
+        End Using
+        Dim second = Payments.NewPayment(sysArgs, "B" & stamp.Substring(3), grower.GroupId, Today.AddDays(1))
+        Torvovia.Core.Util.WrapActionInTransaction(sysArgs, Function(tx As DbTransaction) PaymentCreator.ReversePaymentInvoiceLines(sysArgs, tx, second), False).ThrowIfError()
+        Return second
+    End Function
+
     ''' <summary>The ids of a grower's rows that a payment reads.</summary>
-    Friend Structure Grower
+    Public Structure Grower
         Public GroupId, AccountId, ReceiptId, DespatchId As Integer
     End Structure
 
@@ -85,7 +97,7 @@ Public Module PaymentsAndSummaries
     ''' A grower (payment group, account, module, planting, batch), a receipt of ten 12.5 kg packs (TCE 1.25) of theirs on a
     ''' pallet, six of which are sold on a despatch at 20.00 (its product summary, as 014's profit and loss writes it).
     ''' </summary>
-    Friend Function GrowerReceipt(ByVal sysArgs As ISystemArguments, ByVal stamp As String) As Grower
+    Public Function GrowerReceipt(ByVal sysArgs As ISystemArguments, ByVal stamp As String) As Grower
         Dim g As New Grower
         g.GroupId = PackingLine.Insert(sysArgs, "PaymentGroup", "PaymentGroupCode", "GRP" & stamp, "PaymentGroupDescription", "Growers")
         g.AccountId = PackingLine.Insert(sysArgs, "PaymentAccount", "PaymentAccountCode", "ACC" & stamp, "PaymentAccountDescription", "Grower " & stamp, "PaymentGroupId", g.GroupId, "IncludeInwardsReceipts", 1)
@@ -106,7 +118,7 @@ Public Module PaymentsAndSummaries
     End Function
 
     ''' <summary>The group's internal snapshot payment.</summary>
-    Friend Function SnapshotPaymentId(ByVal sysArgs As ISystemArguments, ByVal groupId As Integer) As Integer
+    Public Function SnapshotPaymentId(ByVal sysArgs As ISystemArguments, ByVal groupId As Integer) As Integer
         Using cmd = sysArgs.Db.GetSqlStringCommand("SELECT MAX(PaymentAccountPaymentId) FROM PaymentAccountPayment WHERE PaymentGroupId = @PaymentGroupId AND IsSnapshot = 1 AND IsInternal = 1")
             sysArgs.Db.AddInParameter(cmd, "PaymentGroupId", DbType.Int32, groupId)
             Return CInt(sysArgs.Db.ExecuteScalar(cmd))
@@ -114,7 +126,7 @@ Public Module PaymentsAndSummaries
     End Function
 
     ''' <summary>A payment's invoice lines: invoice, line, receipt, product, despatch, quantities and amounts, the line that overrides it.</summary>
-    Friend Function InvoiceLines(ByVal sysArgs As ISystemArguments, ByVal paymentAccountPaymentId As Integer) As DataTable
+    Public Function InvoiceLines(ByVal sysArgs As ISystemArguments, ByVal paymentAccountPaymentId As Integer) As DataTable
         Using cmd = sysArgs.Db.GetSqlStringCommand("SELECT PaymentInvoice.InvoiceNumber, PaymentInvoiceLine.PaymentInvoiceLineId, PaymentInvoiceLine.InwardsReceiptId, PaymentInvoiceLine.ProductId, PaymentInvoiceLine.DespatchId, PaymentInvoiceLine.ReceivedTce, PaymentInvoiceLine.SoldTce, PaymentInvoiceLine.SalesTotal, PaymentInvoiceLine.PaymentDue, PaymentInvoiceLine.OverridePaymentInvoiceLineId FROM PaymentInvoice INNER JOIN PaymentInvoiceLine ON PaymentInvoice.PaymentInvoiceId = PaymentInvoiceLine.PaymentInvoiceId WHERE PaymentInvoice.PaymentAccountPaymentId = @PaymentAccountPaymentId ORDER BY PaymentInvoiceLine.PaymentInvoiceLineId")
             sysArgs.Db.AddInParameter(cmd, "PaymentAccountPaymentId", DbType.Int32, paymentAccountPaymentId)
             Return sysArgs.Db.ExecuteDataSet(cmd).Tables(0)
@@ -154,7 +166,7 @@ Public Module PaymentsAndSummaries
     End Function
 
     ''' <summary>The receipt, its bins, the packrun and its packed pallet described at ReceiptSummaries; returns the receipt.</summary>
-    Friend Function PackoutReceipt(ByVal sysArgs As ISystemArguments, ByVal stamp As String, Optional ByVal otherBinKg As Decimal = 600D) As Integer
+    Public Function PackoutReceipt(ByVal sysArgs As ISystemArguments, ByVal stamp As String, Optional ByVal otherBinKg As Decimal = 600D) As Integer
         Dim binId = PackingLine.Insert(sysArgs, "Product", "ProductCode", "BIN" & stamp, "ProductDescription", "Field bin", "Weight", 100D)
         Dim cartonId = PackingLine.Insert(sysArgs, "Product", "ProductCode", "CTN" & stamp, "ProductDescription", "Apples 10 kg", "Weight", 10D)
         Dim plantingId = PackingLine.Insert(sysArgs, "Planting", "PlantingCode", "PL" & stamp)
@@ -182,7 +194,7 @@ Public Module PaymentsAndSummaries
     End Function
 
     ''' <summary>A receipt's inward summaries, each with its packed summaries.</summary>
-    Friend Function ReceiptSummaryRows(ByVal sysArgs As ISystemArguments, ByVal receiptId As Integer) As DataTable
+    Public Function ReceiptSummaryRows(ByVal sysArgs As ISystemArguments, ByVal receiptId As Integer) As DataTable
         Using cmd = sysArgs.Db.GetSqlStringCommand("SELECT i.InwardsReceiptId, i.InstoreProductInwardSummaryId, i.ProductId, i.InwardsQuantity, i.InwardsWeight, p.PalletLineId, p.PackedQuantity, p.PackedWeight FROM InstoreProductInwardSummary i LEFT JOIN InstoreProductPackedSummary p ON p.InstoreProductInwardSummaryId = i.InstoreProductInwardSummaryId WHERE i.InwardsReceiptId = @InwardsReceiptId ORDER BY p.PalletLineId")
             sysArgs.Db.AddInParameter(cmd, "InwardsReceiptId", DbType.Int32, receiptId)
             Return sysArgs.Db.ExecuteDataSet(cmd).Tables(0)
@@ -216,7 +228,7 @@ Public Module PaymentsAndSummaries
     End Function
 
     ''' <summary>The pool and packs described at PoolAssign; returns the pool and the packs' planting.</summary>
-    Friend Function PoolWithPacks(ByVal sysArgs As ISystemArguments, ByVal stamp As String) As Tuple(Of Integer, Integer)
+    Public Function PoolWithPacks(ByVal sysArgs As ISystemArguments, ByVal stamp As String) As Tuple(Of Integer, Integer)
         Dim run As New PaymentRun(sysArgs) With {.PaymentRunNumber = "R" & stamp.Substring(3)}
         run.SaveRecord().ThrowIfError()
         Dim runId = CInt(run.ID)
@@ -244,7 +256,7 @@ Public Module PaymentsAndSummaries
     End Function
 
     ''' <summary>The planting's packs: number, variety, pool, whether assigned by hand.</summary>
-    Friend Function PackPools(ByVal sysArgs As ISystemArguments, ByVal plantingId As Integer) As DataTable
+    Public Function PackPools(ByVal sysArgs As ISystemArguments, ByVal plantingId As Integer) As DataTable
         Using cmd = sysArgs.Db.GetSqlStringCommand("SELECT Pack.PackNumber, Variety.VarietyCode, Pack.PaymentPoolId, Pack.PoolManuallyAssigned FROM Pack INNER JOIN Product ON Product.ProductId = Pack.ProductID INNER JOIN Variety ON Variety.VarietyId = Product.VarietyId WHERE Pack.PlantingID = @PlantingId ORDER BY Pack.PackID")
             sysArgs.Db.AddInParameter(cmd, "PlantingId", DbType.Int32, plantingId)
             Return sysArgs.Db.ExecuteDataSet(cmd).Tables(0)
@@ -306,7 +318,7 @@ Public Module PaymentsAndSummaries
     End Function
 
     ''' <summary>A grower: supplier of accounting branch GROWER, its entity with a contact, a phone, an address and a bank account.</summary>
-    Friend Function MyobGrower(ByVal sysArgs As ISystemArguments, ByVal stamp As String) As Supplier
+    Public Function MyobGrower(ByVal sysArgs As ISystemArguments, ByVal stamp As String) As Supplier
         Dim entityId = PackingLine.Insert(sysArgs, "Entity", "EntityCode", "G" & stamp, "EntityName", "Hillside Orchards Ltd", "FirstNames", "Ana", "Surname", "Hill", "Email", "ana@hillside.test")
         PackingLine.Insert(sysArgs, "EntityAddress", "EntityId", entityId, "StreetNumber", "12", "StreetRoad", "Orchard Road", "Suburb", "Twyford", "CityTown", "Hastings", "PostalCode", "4120", "Country", "New Zealand")
         PackingLine.Insert(sysArgs, "EntityCommunication", "EntityId", entityId, "EntityCommunicationTypeId", 1, "Detail", "06 870 1234")

@@ -166,7 +166,7 @@ Public Module PaymentsAndSummaries
     End Function
 
     ''' <summary>The receipt, its bins, the packrun and its packed pallet described at ReceiptSummaries; returns the receipt.</summary>
-    Public Function PackoutReceipt(ByVal sysArgs As ISystemArguments, ByVal stamp As String, Optional ByVal otherBinKg As Decimal = 600D) As Integer
+    Public Function PackoutReceipt(ByVal sysArgs As ISystemArguments, ByVal stamp As String) As Integer
         Dim binId = PackingLine.Insert(sysArgs, "Product", "ProductCode", "BIN" & stamp, "ProductDescription", "Field bin", "Weight", 100D)
         Dim cartonId = PackingLine.Insert(sysArgs, "Product", "ProductCode", "CTN" & stamp, "ProductDescription", "Apples 10 kg", "Weight", 10D)
         Dim plantingId = PackingLine.Insert(sysArgs, "Planting", "PlantingCode", "PL" & stamp)
@@ -187,7 +187,7 @@ Public Module PaymentsAndSummaries
         Next
         ' Another grower's bin tipped into the same packrun, and the packrun's pallet of 50 cartons in store.
         Dim otherBinId = PackingLine.Insert(sysArgs, "Pallet", "PalletNumber", stamp & "3", "ProductId", binId, "TippedPackrunId", packrunId, "PalletStatusId", 3)
-        PackingLine.Insert(sysArgs, "PalletLine", "PalletId", otherBinId, "ProductId", binId, "Quantity", 6D, "Weight", otherBinKg)
+        PackingLine.Insert(sysArgs, "PalletLine", "PalletId", otherBinId, "ProductId", binId, "Quantity", 6D, "Weight", 600D)
         Dim packedId = PackingLine.Insert(sysArgs, "Pallet", "PalletNumber", stamp & "4", "ProductId", cartonId, "PalletStatusId", 1)
         PackingLine.Insert(sysArgs, "PalletLine", "PalletId", packedId, "ProductId", cartonId, "BatchId", batchId, "PackJobId", packJobId, "Quantity", 50D, "Weight", 500D)
         Return receiptId

@@ -244,12 +244,14 @@ Public Module PaymentsAndSummaries
         Dim packJobId = PackingLine.Insert(sysArgs, "PackJob", "PackrunID", packrunId, "ProductID", productV)
         Dim palletId = PackingLine.Insert(sysArgs, "Pallet", "PalletNumber", stamp & "1", "ProductId", productV)
         Dim tippedId = PackingLine.Insert(sysArgs, "Pallet", "PalletNumber", stamp & "2", "ProductId", productV, "TippedPackrunId", packrunId)
+        Dim packNo As Integer = 0
         For Each pack In {New With {.Product = productV, .Pallet = palletId, .Pool = -1, .Manual = 0},
                           New With {.Product = productV, .Pallet = palletId, .Pool = -1, .Manual = 0},
                           New With {.Product = productV, .Pallet = tippedId, .Pool = -1, .Manual = 0},
                           New With {.Product = productW, .Pallet = palletId, .Pool = poolId, .Manual = 0},
                           New With {.Product = productW, .Pallet = palletId, .Pool = poolId, .Manual = 1}}
-            PackingLine.Insert(sysArgs, "Pack", "PackNumber", stamp & pack.Product & pack.Pool & pack.Manual & pack.Pallet, "ProductID", pack.Product, "PlantingID", plantingId, "PalletID", pack.Pallet,
+            packNo += 1
+            PackingLine.Insert(sysArgs, "Pack", "PackNumber", stamp & packNo, "ProductID", pack.Product, "PlantingID", plantingId, "PalletID", pack.Pallet,
                                "PackJobID", packJobId, "BatchId", batchId, "PaymentPoolId", pack.Pool, "PoolManuallyAssigned", pack.Manual)
         Next
         Return Tuple.Create(poolId, plantingId)

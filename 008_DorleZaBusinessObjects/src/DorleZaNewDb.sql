@@ -7045,6 +7045,7 @@ GROUP BY d.[DespatchID], o.[OrderID], c.[ExternalCustomerCode], tc.[SCAC], d.[Co
   p.[ExternalProductCode], p.[ProductCode], cpd.[CustomerProductNumber], c.[CustomerGroupID], pa.[PalletTypeId], p.[ProductId],
   ol.[OrderedProductOrderLineId], ol.[LineNumber], p.[ExternalProductBarCode], p.[ProductDescription], u.[OrderUnitTypeCode], ol.[Quantity],
   ol.[PricePerUnit], p.[Weight], prn.[PackrunCode], h.[HandlingUnitCode];
+GO
 -- issue 36 / 003 pay-run snapshot (PaymentCreator.CreatePaymentSnapshot through PaymentPricingDataProvider.FetchPricingDataSource,
 -- vw_PaymentPricingReceived.FetchReceivedForPayments): one row a pack received on an inwards receipt, with its payment account (the
 -- pack's) and group, its planting's grower, module, variety, sub-variety, produce and season, the receipt and its pallet's pick type;

@@ -17,6 +17,23 @@ Public Module Documents
             Console.Error.WriteLine("usage: despatch-documents <folder>")
             Return 2
         End If
+        Dim despatchId As Integer = CustomerDespatch(sysArgs)
+        Dim despatch As New Despatch(sysArgs)
+        despatch.OpenRecord(despatchId).ThrowIfError()
+        IO.Directory.CreateDirectory(args(0))
+        Console.WriteLine("despatch " & despatchId & ":")
+        Export(ReportHelper.CreateConsignmentNoteReport(sysArgs, despatchId), IO.Path.Combine(args(0), "consignment-note.txt"))
+        Export(ReportHelper.CreateDeliveryDocket(sysArgs, despatchId), IO.Path.Combine(args(0), "delivery-docket.txt"))
+        Export(ReportHelper.CreateSalesInvoiceReport(sysArgs, despatch), IO.Path.Combine(args(0), "sales-invoice.txt"))
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' The despatch of despatch-documents: a customer's order (its delivery address, the source facility, a transport
+    ''' company, one pallet of 6 cartons on an order line with the customer group's product description) and the GST
+    ''' rate of today unless one is set. Returns its id.
+    ''' </summary>
+    Friend Function CustomerDespatch(ByVal sysArgs As ISystemArguments) As Integer
         Dim stamp As String = Now.ToString("MMddHHmmss")
         Dim customerEntityId = PackingLine.Insert(sysArgs, "Entity", "EntityCode", "C" & stamp, "EntityName", "Fresh Market Ltd")
         Dim addressId = PackingLine.Insert(sysArgs, "EntityAddress", "EntityId", customerEntityId, "StreetNumber", "12", "StreetRoad", "Market Road", "Suburb", "Epping", "CityTown", "Sydney", "Region", "NSW", "PostalCode", "2121", "Country", "Australia")
@@ -33,7 +50,7 @@ Public Module Documents
         Dim productId = PackingLine.Insert(sysArgs, "Product", "ProductCode", "P" & stamp, "ProductDescription", "Apples 12.5 kg", "HandlingUnitId", unitId, "GradeId", gradeId, "Weight", 12.5D, "FruitPerPack", 80)
         PackingLine.Insert(sysArgs, "CustomerGroupProductDefinition", "CustomerGroupId", groupId, "ProductId", productId, "CustomerProductNumber", "FM-APL-12", "CustomerProductDescription", "Apples 12.5 kg carton")
         Dim despatchId = PackingLine.Insert(sysArgs, "Despatch", "DespatchRef", "D" & stamp, "DespatchDate", Today.ToString("yyyyMMdd"), "OrderID", orderId, "EntityAddressID", addressId, "SourceFacilityId", facilityId, "LocalTransportCompanyID", transportId, "Truck", "TRK 1", "Driver", "Sam")
-        Dim lineId = PackingLine.Insert(sysArgs, "OrderLine", "OrderID", orderId, "ProductID", productId, "Quantity", 6D, "OrderUnitTypeID", 1, "PricePerUnit", 24D, "Amount", 144D, "DespatchId", despatchId)
+        Dim lineId = PackingLine.Insert(sysArgs, "OrderLine", "OrderID", orderId, "ProductID", productId, "Quantity", 6D, "OrderUnitTypeID", 1, "PricePerUnit", 24D, "Amount", 144D, "DespatchId", despatchId, "IsOrderedProduct", 1)
         Dim palletId = PackingLine.Insert(sysArgs, "Pallet", "PalletNumber", "9" & stamp, "PalletTypeId", palletTypeId, "ProductId", productId)
         For i As Integer = 1 To 6
             Dim packId = PackingLine.Insert(sysArgs, "Pack", "PackNumber", stamp & i.ToString("000"), "ProductID", productId, "PalletID", palletId, "Weight", 12.5D)
@@ -43,14 +60,7 @@ Public Module Documents
         Using cmd = sysArgs.Db.GetSqlStringCommand("IF NOT EXISTS (SELECT * FROM GSTRate WHERE StartDate <= GETDATE() AND EndDate >= GETDATE()) INSERT INTO GSTRate (StartDate, Rate) VALUES ('20000101', 15)")
             sysArgs.Db.ExecuteNonQuery(cmd)
         End Using
-        Dim despatch As New Despatch(sysArgs)
-        despatch.OpenRecord(despatchId).ThrowIfError()
-        IO.Directory.CreateDirectory(args(0))
-        Console.WriteLine("despatch " & despatchId & ":")
-        Export(ReportHelper.CreateConsignmentNoteReport(sysArgs, despatchId), IO.Path.Combine(args(0), "consignment-note.txt"))
-        Export(ReportHelper.CreateDeliveryDocket(sysArgs, despatchId), IO.Path.Combine(args(0), "delivery-docket.txt"))
-        Export(ReportHelper.CreateSalesInvoiceReport(sysArgs, despatch), IO.Path.Combine(args(0), "sales-invoice.txt"))
-        Return 0
+        Return despatchId
     End Function
 
     ''' <summary>
@@ -121,7 +131,7 @@ Public Module Documents
         Return packrunId
     End Function
 
-    Private Sub Export(ByVal report As XtraReport, ByVal file As String)
+    Friend Sub Export(ByVal report As XtraReport, ByVal file As String)
         report.CreateDocument()
         report.ExportToText(file)
         Console.WriteLine(file & ": " & IO.File.ReadAllLines(file).Length & " lines")

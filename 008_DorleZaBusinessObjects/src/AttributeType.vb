@@ -1501,7 +1501,6 @@ Public Class AttributeType : Inherits Torvovia.Core.BaseBusinessClass
         Customer = 3
         Marketer = 4
         Product = 5
-        Location = Facility
     End Enum
 
 End Class

@@ -6722,3 +6722,140 @@ FROM [dbo].[PackToSubProduct] ps
   INNER JOIN [dbo].[Product] p ON p.[ProductId] = ps.[ProductId]
 WHERE ps.[DeletedDate] > GETDATE();
 GO
+-- issue 36 / 016 ReportHelper.CreateBillofLading (the SELRETOR bill of lading, also e-mailed by EmailBillofLading): the
+-- delivery docket's rows, one a despatched pack, with its despatch's bill of lading comments.
+CREATE VIEW [dbo].[vw_SELRETORBillOfLading] AS
+SELECT dd.[DespatchID], dd.[DespatchDate], dd.[OrderID], dd.[OrderNumber], dd.[PONumber], dd.[SourceFacilityDescription],
+  dd.[CustomerProductDescription], dd.[Quantity], dd.[TransportCompanyDescription], dd.[MarketerDescription], dd.[Weight],
+  dd.[CustomerDescription], dd.[TraderDescription], dd.[BillofLadingComments], dd.[TransportTemp], dd.[FreightCustomerNumber],
+  dd.[FreightChargeCode], dd.[DestinationStreetNo], dd.[DestinationRoad], dd.[DestinationSuburb], dd.[DestinationTown],
+  dd.[DestinationPostCode], dd.[DestinationCountry], dd.[PalletNumber]
+FROM [dbo].[vw_DeliveryDocket] dd;
+GO
+-- issue 36 / 016 ReportHelper.CreatePickTicketReport (the SELRETOR pick ticket): a row per pallet and order line of a
+-- despatch, FullPalletQuantity its packs on the despatch, with the ship-to address (the despatch's), the warehouse
+-- (its source facility and the facility's address), the carrier (local transport company), the shipper (the order's
+-- marketer), the order's trader, payment method and terms, and the first pack's batch as the lot number.
+CREATE VIEW [dbo].[vw_DespatchPickTicket] AS
+SELECT da.[StreetNumber] AS [ShipStreetNum], da.[StreetRoad] AS [ShipRoad], da.[Suburb] AS [ShipSuburb], da.[CityTown] AS [ShipTown],
+  da.[Country] AS [ShipCountry], da.[PostalCode] AS [ShipPostalCode], o.[OrderNumber], d.[DespatchDate] AS [ShipDate], o.[PONumber],
+  tr.[TraderCode], tr.[TraderDescription], d.[EstimatedArrivalDate] AS [DeliveryDate], t.[TransportCompanyCode] AS [CarrierCode],
+  t.[TransportCompanyDescription] AS [CarrierDescription], m.[MarketerCode] AS [ShipperCode], m.[MarketerDescription] AS [ShipperDescription],
+  f.[FacilityCode] AS [WhrseCode], f.[FacilityDescription] AS [WhrseDescription], f.[Phone], d.[TransportTemp], pr.[ProductDescription],
+  b.[BrandCode], pr.[ProductOf], d.[CarrierConfirmationComments], fa.[StreetNumber] AS [WhrseStreetNum], fa.[StreetRoad] AS [WhrseRoad],
+  fa.[Suburb] AS [WhrseSuburb], fa.[CityTown] AS [WhrseCity], fa.[Country] AS [WhrseCountry], fa.[PostalCode] AS [WhrsePostalCode],
+  c.[CustomerCode], c.[CustomerDescription], d.[DespatchRef], d.[DespatchID], ol.[PricePerUnit], o.[DeliveryDocketNumber],
+  o.[PaymentTerms], o.[OrderDate], d.[PickTicketComments], pm.[PaymentMethodDescription], COUNT(dpk.[PackId]) AS [FullPalletQuantity],
+  pa.[PalletNumber], pa.[AlternatePalletNumber], ol.[Quantity] AS [OrderQuantity], fc.[FreightChargeCode], MIN(bt.[BatchCode]) AS [LotNumber]
+FROM [dbo].[DespatchPack] dpk
+  INNER JOIN [dbo].[Despatch] d ON d.[DespatchID] = dpk.[DespatchId]
+  INNER JOIN [dbo].[Pallet] pa ON pa.[PalletId] = dpk.[PalletId]
+  INNER JOIN [dbo].[Pack] p ON p.[PackID] = dpk.[PackId]
+  INNER JOIN [dbo].[Product] pr ON pr.[ProductId] = p.[ProductID]
+  LEFT JOIN [dbo].[Brand] b ON b.[BrandId] = pr.[BrandID]
+  LEFT JOIN [dbo].[Batch] bt ON bt.[BatchId] = p.[BatchId]
+  LEFT JOIN [dbo].[OrderLine] ol ON ol.[OrderLineID] = dpk.[DispatchedOrderLineId]
+  LEFT JOIN [dbo].[Order] o ON o.[OrderID] = d.[OrderID]
+  LEFT JOIN [dbo].[Customer] c ON c.[CustomerID] = o.[CustomerID]
+  LEFT JOIN [dbo].[Trader] tr ON tr.[TraderId] = o.[TraderId]
+  LEFT JOIN [dbo].[Marketer] m ON m.[MarketerId] = o.[MarketerId]
+  LEFT JOIN [dbo].[PaymentMethod] pm ON pm.[PaymentMethodID] = o.[PaymentMethodId]
+  LEFT JOIN [dbo].[EntityAddress] da ON da.[EntityAddressId] = d.[EntityAddressID]
+  LEFT JOIN [dbo].[TransportCompany] t ON t.[TransportCompanyId] = d.[LocalTransportCompanyID]
+  LEFT JOIN [dbo].[FreightCharge] fc ON fc.[FreightChargeId] = d.[FreightChargeId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = d.[SourceFacilityId]
+  LEFT JOIN [dbo].[EntityAddress] fa ON fa.[EntityId] = f.[EntityId]
+WHERE dpk.[DeletedDate] > GETDATE()
+GROUP BY da.[StreetNumber], da.[StreetRoad], da.[Suburb], da.[CityTown], da.[Country], da.[PostalCode], o.[OrderNumber], d.[DespatchDate],
+  o.[PONumber], tr.[TraderCode], tr.[TraderDescription], d.[EstimatedArrivalDate], t.[TransportCompanyCode], t.[TransportCompanyDescription],
+  m.[MarketerCode], m.[MarketerDescription], f.[FacilityCode], f.[FacilityDescription], f.[Phone], d.[TransportTemp], pr.[ProductDescription],
+  b.[BrandCode], pr.[ProductOf], d.[CarrierConfirmationComments], fa.[StreetNumber], fa.[StreetRoad], fa.[Suburb], fa.[CityTown], fa.[Country],
+  fa.[PostalCode], c.[CustomerCode], c.[CustomerDescription], d.[DespatchRef], d.[DespatchID], ol.[PricePerUnit], o.[DeliveryDocketNumber],
+  o.[PaymentTerms], o.[OrderDate], d.[PickTicketComments], pm.[PaymentMethodDescription], pa.[PalletNumber], pa.[AlternatePalletNumber],
+  ol.[Quantity], fc.[FreightChargeCode];
+GO
+-- issue 36 / 016 ReportHelper.CreateOrderConfirmationReport (ReportDataFactory.GetOrderConfirmationDataSource): a row per
+-- order line of a despatch, with its order's shipping (vessel, voyage, ports, shipping company, market, currency) and the
+-- despatch's container; PackQuantity the line's quantity, NettWeight that times the product's weight, PricePerKG the
+-- line's price over it. No table holds a shipping mark or a gross weight: Mark and GrossWeight are NULL.
+CREATE VIEW [dbo].[vw_OrderConfirmation] AS
+SELECT o.[OrderID], d.[DespatchID], d.[DespatchRef], d.[DespatchDate], v.[VesselDescription], o.[Voyage], o.[OrderNumber], o.[LoadPortId],
+  lp.[PortDescription] AS [LoadPortDescription], o.[ShippingCompanyId], sc.[ShippingCompanyName], o.[CustomerID], c.[CustomerDescription],
+  o.[WaybillNumber], o.[PaymentTerms], o.[CurrencyId], cur.[CurrencyDescription], o.[ExchangeRate], d.[GSTApplicable], d.[ContainerNumber],
+  d.[SealNumber], CAST(NULL AS NVARCHAR(50)) AS [Mark], o.[PortId], dp.[PortDescription], d.[EstimatedArrivalDate], o.[MarketId],
+  mk.[MarketDescription], ol.[Quantity] AS [PackQuantity], CAST(NULL AS DECIMAL(18,4)) AS [GrossWeight], ol.[Quantity] * pr.[Weight] AS [NettWeight],
+  pr.[ProductDescription], ol.[PricePerUnit], CASE WHEN pr.[Weight] > 0 THEN ol.[PricePerUnit] / pr.[Weight] END AS [PricePerKG]
+FROM [dbo].[OrderLine] ol
+  INNER JOIN [dbo].[Order] o ON o.[OrderID] = ol.[OrderID]
+  INNER JOIN [dbo].[Product] pr ON pr.[ProductId] = ol.[ProductID]
+  LEFT JOIN [dbo].[Despatch] d ON d.[DespatchID] = ol.[DespatchId]
+  LEFT JOIN [dbo].[Customer] c ON c.[CustomerID] = o.[CustomerID]
+  LEFT JOIN [dbo].[Vessel] v ON v.[VesselId] = o.[VesselId]
+  LEFT JOIN [dbo].[Port] lp ON lp.[PortId] = o.[LoadPortId]
+  LEFT JOIN [dbo].[Port] dp ON dp.[PortId] = o.[PortId]
+  LEFT JOIN [dbo].[ShippingCompany] sc ON sc.[ShippingCompanyId] = o.[ShippingCompanyId]
+  LEFT JOIN [dbo].[Currency] cur ON cur.[CurrencyId] = o.[CurrencyId]
+  LEFT JOIN [dbo].[Market] mk ON mk.[MarketId] = o.[MarketId]
+WHERE ol.[DeletedDate] > GETDATE();
+GO
+-- issue 36 / 016 ReportHelper.CreateOrderSummaryReport (ReportDataFactory.GetOrderSummaryReportDataSource): a row per
+-- order line, with its order, status, type, unit, customer and group, product, the line's despatch (its date and local
+-- transport company), the order's trader and supplier module; AmountDefaultCurrency the amount over the exchange rate.
+CREATE VIEW [dbo].[vw_OrderSummaryReport] AS
+SELECT o.[OrderID], o.[OrderNumber], o.[PONumber], o.[VersionNo], o.[OrderDate], o.[RequiredDate], o.[Comment], o.[Priced], o.[OrderStatusID],
+  os.[OrderStatusDescription], o.[OrderTypeID], ot.[OrderTypeDescription], ol.[OrderUnitTypeID], ou.[OrderUnitTypeCode], o.[CustomerID],
+  c.[CustomerCode], c.[CustomerDescription], c.[CustomerGroupID], cg.[CustomerGroupCode], cg.[CustomerGroupDescription], ol.[ProductID] AS [ProductId],
+  pr.[ProductCode], pr.[ProductDescription], pr.[FruitPerPack], ol.[OrderLineID], ol.[LineNumber], ol.[Quantity], ol.[PricePerUnit], ol.[Amount],
+  ol.[IndicativePricePerUnit], ol.[IsOrderedProduct], d.[DespatchDate], sm.[SupplierModuleDescription] AS [Order Supplier Module],
+  cur.[CurrencyCode], o.[ExchangeRate], CASE WHEN o.[ExchangeRate] > 0 THEN ol.[Amount] / o.[ExchangeRate] ELSE ol.[Amount] END AS [AmountDefaultCurrency],
+  d.[LocalTransportCompanyID] AS [TransportCompanyId], t.[TransportCompanyCode], tr.[TraderCode], tr.[TraderDescription], o.[FacilityId],
+  f.[FacilityCode], f.[FacilityDescription], o.[DeletedDate] AS [OrderDeletedDate], ol.[DeletedDate] AS [OrderLineDeletedDate]
+FROM [dbo].[OrderLine] ol
+  INNER JOIN [dbo].[Order] o ON o.[OrderID] = ol.[OrderID]
+  LEFT JOIN [dbo].[OrderStatus] os ON os.[OrderStatusID] = o.[OrderStatusID]
+  LEFT JOIN [dbo].[OrderType] ot ON ot.[OrderTypeID] = o.[OrderTypeID]
+  LEFT JOIN [dbo].[OrderUnitType] ou ON ou.[OrderUnitTypeID] = ol.[OrderUnitTypeID]
+  LEFT JOIN [dbo].[Customer] c ON c.[CustomerID] = o.[CustomerID]
+  LEFT JOIN [dbo].[CustomerGroup] cg ON cg.[CustomerGroupID] = c.[CustomerGroupID]
+  LEFT JOIN [dbo].[Product] pr ON pr.[ProductId] = ol.[ProductID]
+  LEFT JOIN [dbo].[Despatch] d ON d.[DespatchID] = ol.[DespatchId]
+  LEFT JOIN [dbo].[TransportCompany] t ON t.[TransportCompanyId] = d.[LocalTransportCompanyID]
+  LEFT JOIN [dbo].[Trader] tr ON tr.[TraderId] = o.[TraderId]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = o.[SupplierModuleId]
+  LEFT JOIN [dbo].[Currency] cur ON cur.[CurrencyId] = o.[CurrencyId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = o.[FacilityId];
+GO
+-- issue 36 / 016 ReportHelper.CreateProductInventoryReport and WebPortalReportHelper.GetInventoryReport: the packs in
+-- store (status 2) counted per product, the facility of their pallet and their grower (the planting's supplier).
+CREATE VIEW [dbo].[vw_ProductInventoryList] AS
+SELECT pr.[ProductId], pr.[ProductCode], pr.[ProductDescription], pr.[ProductSizeId], ps.[ProductSizeCode], pr.[GradeId], g.[GradeCode],
+  pr.[ProduceId], pd.[ProduceDescription], pr.[VarietyId], v.[VarietyDescription], pr.[BrandID], b.[BrandDescription], pa.[FacilityId],
+  f.[FacilityDescription], sm.[SupplierId], s.[SupplierDescription], ISNULL(h.[CountUnitsAtPalletLevel], 0) AS [CountUnitsAtPalletLevel],
+  COUNT(pk.[PackID]) AS [Quantity], pr.[HandlingUnitId], h.[HandlingUnitCode]
+FROM [dbo].[Pack] pk
+  INNER JOIN [dbo].[Pallet] pa ON pa.[PalletId] = pk.[PalletID]
+  INNER JOIN [dbo].[Product] pr ON pr.[ProductId] = pk.[ProductID]
+  LEFT JOIN [dbo].[ProductSize] ps ON ps.[ProductSizeId] = pr.[ProductSizeId]
+  LEFT JOIN [dbo].[Grade] g ON g.[GradeId] = pr.[GradeId]
+  LEFT JOIN [dbo].[Produce] pd ON pd.[ProduceId] = pr.[ProduceId]
+  LEFT JOIN [dbo].[Variety] v ON v.[VarietyId] = pr.[VarietyId]
+  LEFT JOIN [dbo].[Brand] b ON b.[BrandId] = pr.[BrandID]
+  LEFT JOIN [dbo].[HandlingUnit] h ON h.[HandlingUnitId] = pr.[HandlingUnitId]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = pa.[FacilityId]
+  LEFT JOIN [dbo].[Planting] pl ON pl.[PlantingId] = pk.[PlantingID]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = pl.[SupplierModuleId]
+  LEFT JOIN [dbo].[Supplier] s ON s.[SupplierId] = sm.[SupplierId]
+WHERE pk.[DeletedDate] > GETDATE() AND pk.[PackStatusID] = 2
+GROUP BY pr.[ProductId], pr.[ProductCode], pr.[ProductDescription], pr.[ProductSizeId], ps.[ProductSizeCode], pr.[GradeId], g.[GradeCode],
+  pr.[ProduceId], pd.[ProduceDescription], pr.[VarietyId], v.[VarietyDescription], pr.[BrandID], b.[BrandDescription], pa.[FacilityId],
+  f.[FacilityDescription], sm.[SupplierId], s.[SupplierDescription], h.[CountUnitsAtPalletLevel], pr.[HandlingUnitId], h.[HandlingUnitCode];
+GO
+-- issue 36 / 016 WebPortalReportHelper.GetInventoryReport (008 WebPortalSecurityObject): the objects (suppliers,
+-- facilities, ...) that a web portal user's security group grants for each functionality.
+CREATE VIEW [dbo].[vw_WebPortalUserObjectIds] AS
+SELECT u.[ASPUserId], o.[AttributeTypeId], o.[ObjectId], sgf.[FunctionalityId]
+FROM [dbo].[WebPortalUser] u
+  INNER JOIN [dbo].[SecurityGroupFunctionality] sgf ON sgf.[SecurityGroupId] = u.[SecurityGroupId] AND sgf.[DeletedDate] > GETDATE()
+  INNER JOIN [dbo].[SecurityGroupFunctionalityObject] o ON o.[SecurityGroupFunctionalityId] = sgf.[SecurityGroupFunctionalityId]
+WHERE u.[DeletedDate] > GETDATE() AND o.[DeletedDate] > GETDATE();
+GO

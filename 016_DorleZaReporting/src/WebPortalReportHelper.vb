@@ -96,7 +96,7 @@ Public Class WebPortalReportHelper
             Dim linkTables = New Dictionary(Of AttributeType.AttributeTypeIndex, Dictionary(Of String, String)) From
                     {
                         {AttributeType.AttributeTypeIndex.Supplier, New Dictionary(Of String, String) From {{"vw_ProductInventoryList", "SupplierId"}}},
-                        {AttributeType.AttributeTypeIndex.[Location], New Dictionary(Of String, String) From {{"vw_ProductInventoryList", "FacilityId"}}}
+                        {AttributeType.AttributeTypeIndex.Facility, New Dictionary(Of String, String) From {{"vw_ProductInventoryList", "FacilityId"}}}
                     }
             WebPortalSecurityArgsBuilder.BuildSecurityArgs(linkTables, args, userSecurity, functionality)
 

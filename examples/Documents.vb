@@ -33,7 +33,7 @@ Public Module Documents
     ''' company, one pallet of 6 cartons on an order line with the customer group's product description) and the GST
     ''' rate of today unless one is set. Returns its id.
     ''' </summary>
-    Friend Function CustomerDespatch(ByVal sysArgs As ISystemArguments) As Integer
+    Public Function CustomerDespatch(ByVal sysArgs As ISystemArguments) As Integer
         Dim stamp As String = Now.ToString("MMddHHmmss")
         Dim customerEntityId = PackingLine.Insert(sysArgs, "Entity", "EntityCode", "C" & stamp, "EntityName", "Fresh Market Ltd")
         Dim addressId = PackingLine.Insert(sysArgs, "EntityAddress", "EntityId", customerEntityId, "StreetNumber", "12", "StreetRoad", "Market Road", "Suburb", "Epping", "CityTown", "Sydney", "Region", "NSW", "PostalCode", "2121", "Country", "Australia")

@@ -78,9 +78,10 @@ Public Module OrderDocuments
     End Function
 
     ''' <summary>
-    ''' export-documents &lt;folder&gt;: makes a despatch shipped on a vessel (the order's vessel, voyage and booking, the
-    ''' despatch's container and seal) with the heat treatment settings, and writes its bill of lading and the order's
-    ''' heat treatment certificate to the folder as text.
+    ''' export-documents &lt;folder&gt;: makes a despatch of a grower's apples shipped on a vessel (the order's vessel, voyage,
+    ''' booking, ports and market, the despatch's container and seal, the export permit, the order inspected today) with the heat treatment settings and
+    ''' 7 inspection days, and writes its bill of lading, the order's heat treatment certificate and its declaration of
+    ''' conformity (the squash exporters' layout) to the folder as text.
     ''' </summary>
     Public Function ExportDocuments(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
         If args.Length <> 1 Then
@@ -93,11 +94,25 @@ Public Module OrderDocuments
             .HeatTreatmentCoreTemperature = "56 C"
             .HeatTreatmentDurationOfTreatment = "30 minutes"
             .HeatTreatmentPalletMaterial = "Pinus radiata"
+            .InspectionDays = "7"
         End With
         Dim despatchId As Integer = Documents.CustomerDespatch(sysArgs)
+        ' What an export despatch carries besides: the product's produce, the packs' grower (a planting certified SMUT
+        ' free), and the order's vessel, ports and market.
+        Dim produceId = PackingLine.Insert(sysArgs, "Produce", "ProduceCode", "A" & despatchId, "ProduceDescription", "Apples")
+        Dim supplierId = PackingLine.Insert(sysArgs, "Supplier", "SupplierCode", "G" & despatchId, "SupplierDescription", "Valley Growers")
+        Dim moduleId = PackingLine.Insert(sysArgs, "SupplierModule", "SupplierId", supplierId, "SupplierModuleCode", "B" & despatchId, "SupplierModuleDescription", "Block 1")
+        Dim plantingId = PackingLine.Insert(sysArgs, "Planting", "SupplierModuleId", moduleId, "ProduceId", produceId, "PlantingCode", "P" & despatchId, "SMUTCertNumber", "SM-3141")
+        Execute(sysArgs, "UPDATE [dbo].[Product] SET ProduceId = @produce WHERE ProductId IN (SELECT ProductId FROM [dbo].[DespatchPack] WHERE DespatchId = @id)", "id", despatchId, "produce", produceId)
+        Execute(sysArgs, "UPDATE [dbo].[Pack] SET PlantingID = @planting WHERE PackID IN (SELECT PackId FROM [dbo].[DespatchPack] WHERE DespatchId = @id)", "id", despatchId, "planting", plantingId)
         Dim vesselId = PackingLine.Insert(sysArgs, "Vessel", "VesselCode", "V" & despatchId, "VesselDescription", "Southern Star")
-        Execute(sysArgs, "UPDATE [dbo].[Order] SET VesselId = @vessel, Voyage = @voyage, BookingRefNo = @booking WHERE OrderID = (SELECT OrderID FROM [dbo].[Despatch] WHERE DespatchID = @id)",
-                "id", despatchId, "vessel", vesselId, "voyage", "SS042", "booking", "BK-7781")
+        Dim loadPortId = PackingLine.Insert(sysArgs, "Port", "PortCode", "NPE" & despatchId, "PortDescription", "Napier")
+        Dim portId = PackingLine.Insert(sysArgs, "Port", "PortCode", "OSA" & despatchId, "PortDescription", "Osaka")
+        Dim marketId = PackingLine.Insert(sysArgs, "Market", "MarketCode", "JP" & despatchId, "MarketDescription", "Japan")
+        Execute(sysArgs, "UPDATE [dbo].[Order] SET VesselId = @vessel, Voyage = @voyage, BookingRefNo = @booking, ExportPermitNumber = @permit, OrderDate = @today, InspectionDate = @today, " &
+                "LoadPortId = @loadPort, PortId = @port, MarketId = @market WHERE OrderID = (SELECT OrderID FROM [dbo].[Despatch] WHERE DespatchID = @id)",
+                "id", despatchId, "vessel", vesselId, "voyage", "SS042", "booking", "BK-7781", "permit", "EP-5521", "today", Today.ToString("yyyyMMdd"),
+                "loadPort", loadPortId, "port", portId, "market", marketId)
         Execute(sysArgs, "UPDATE [dbo].[Despatch] SET ContainerNumber = @container, SealNumber = @seal, BillofLadingComments = @comments WHERE DespatchID = @id",
                 "id", despatchId, "container", "MSCU 123456-7", "seal", "S-998877", "comments", "Keep at 1 C")
         Dim despatch As New Despatch(sysArgs)
@@ -106,6 +121,14 @@ Public Module OrderDocuments
         Console.WriteLine("despatch " & despatchId & ":")
         Documents.Export(ReportHelper.CreateBillofLading(sysArgs, despatchId), IO.Path.Combine(args(0), "bill-of-lading.txt"))
         Documents.Export(ReportHelper.CreateHeatTreatmentCertificateReport(sysArgs, despatch.OrderId), IO.Path.Combine(args(0), "heat-treatment-certificate.txt"))
+        ' The declaration of conformity is the squash exporters' document (their layout, AppRegistry's UseBrasaZaquashDocuments).
+        Dim squashDocuments As Boolean = Registry.AppReg(sysArgs).UseBrasaZaquashDocuments
+        Registry.AppReg(sysArgs).UseBrasaZaquashDocuments = True
+        Try
+            Documents.Export(ReportHelper.CreateDorrotiaDeclarationOfConformity(sysArgs, despatch.OrderId), IO.Path.Combine(args(0), "declaration-of-conformity.txt"))
+        Finally
+            Registry.AppReg(sysArgs).UseBrasaZaquashDocuments = squashDocuments
+        End Try
         Return 0
     End Function
 

@@ -5185,7 +5185,9 @@ GO
 -- ReportDataFactory.GetDeliveryDocketDataSource, which sums and groups it): one row a despatched pack, with its
 -- pallet, product, order, customer, delivery address, source facility and grower; Quantity 1, Kgs, net and payload
 -- weight the pack's weight (the data source adds the pallet's tare); figures no table holds (price per kg, gross
--- weight, days to destination, class, tiered product) NULL.
+-- weight, days to destination, class, tiered product) NULL. Issue 36: also the columns of the export consignment note
+-- (GetExportDeliveryDocketDataSource, e.g. EmailExportConsignmentNote): alternate pallet number, pack date, departure,
+-- vessel, container type, port and growing method codes.
 CREATE VIEW [dbo].[vw_DeliveryDocket] AS
 SELECT D.DespatchID, D.DespatchRef, D.DespatchDate, D.EstimatedArrivalDate, D.PalletSpaces, D.ChepDocketNumber, D.Docket2,
   D.Docket3, O.OrderID, O.OrderTypeID, O.OrderNumber, O.PONumber, F.FacilityCode AS SourceFacilityCode,
@@ -5213,7 +5215,9 @@ SELECT D.DespatchID, D.DespatchRef, D.DespatchDate, D.EstimatedArrivalDate, D.Pa
   H.HandlingUnitCode, CAST(NULL AS NVARCHAR(100)) AS TieredProductDescription, CAST(NULL AS NVARCHAR(50)) AS TieredProductCode,
   OL.Quantity AS OrderedQuantity, O.PaymentTerms, TR.TraderCode, TR.TraderDescription, D.BillofLadingComments,
   D.TransportTemp, D.FreightCustomerNumber, D.DeliveryNote, FC.FreightChargeCode, OU.OrderUnitTypeCode,
-  SU.SupplierDescription
+  SU.SupplierDescription, PA.AlternatePalletNumber, P.PackedOnDate, D.EstDepartureDate, VS.VesselCode, CT.ContainerTypeCode,
+  CT.ContainerTypeDescription, LP.PortCode AS LoadPortCode, DP.PortCode AS DestinationPortCode, GM.Code AS GrowingMethodCode,
+  GM.Description AS GrowingMethodDescription
 FROM [dbo].[DespatchPack] AS DPK INNER JOIN [dbo].[Despatch] AS D ON DPK.DespatchId = D.DespatchID
   INNER JOIN [dbo].[Pack] AS P ON DPK.PackId = P.PackID
   INNER JOIN [dbo].[Pallet] AS PA ON P.PalletID = PA.PalletId
@@ -5252,6 +5256,8 @@ FROM [dbo].[DespatchPack] AS DPK INNER JOIN [dbo].[Despatch] AS D ON DPK.Despatc
   LEFT OUTER JOIN [dbo].[SupplierModule] AS SM ON PL.SupplierModuleId = SM.SupplierModuleId
   LEFT OUTER JOIN [dbo].[Supplier] AS GR ON SM.SupplierId = GR.SupplierId
   LEFT OUTER JOIN [dbo].[Supplier] AS SU ON D.SupplierID = SU.SupplierId
+  LEFT OUTER JOIN [dbo].[ContainerType] AS CT ON D.ContainerTypeId = CT.ContainerTypeId
+  LEFT OUTER JOIN [dbo].[GrowingMethod] AS GM ON PR.GrowingMethodId = GM.GrowingMethodId
 GO
 -- issue 20 / 016 documents (ReportHelper's sales invoice for a despatch not yet exported): one row an order line
 -- despatched, with its despatch, order, customer, delivery address and source facility; the line's quantity, price
@@ -6858,4 +6864,38 @@ FROM [dbo].[WebPortalUser] u
   INNER JOIN [dbo].[SecurityGroupFunctionality] sgf ON sgf.[SecurityGroupId] = u.[SecurityGroupId] AND sgf.[DeletedDate] > GETDATE()
   INNER JOIN [dbo].[SecurityGroupFunctionalityObject] o ON o.[SecurityGroupFunctionalityId] = sgf.[SecurityGroupFunctionalityId]
 WHERE u.[DeletedDate] > GETDATE() AND o.[DeletedDate] > GETDATE();
+GO
+-- issue 36 / 016 ReportHelper.CreateDorrotiaDeclarationOfConformity (the squash exporters' declaration of conformity,
+-- DeclarationOfConformitySquash): one row a despatched pack of an order, with its despatch's container and shipping, the
+-- order's inspection, vessel, ports and export permit, the pallet, product, planting (its SMUT certificate), grower,
+-- marketer and market; Quantity 1, Kgs, net and payload weight the pack's weight. No table holds the days to
+-- destination: DaysToDestination is NULL.
+CREATE VIEW [dbo].[vw_DeclarationOfConformityBrasaza] AS
+SELECT d.[DespatchID], d.[DespatchRef], d.[DespatchDate], d.[ContainerNumber], d.[SealNumber], d.[EstDepartureDate], d.[EstimatedArrivalDate],
+  CAST(NULL AS INT) AS [DaysToDestination], prn.[Instructions], d.[GrossWeight] AS [ContainerGrossWeight], d.[ContainerTareWeight], o.[OrderID],
+  o.[OrderTypeID], o.[OrderNumber], o.[InspectionDate], o.[BookingRefNo], o.[Voyage], o.[DeliveryDocketNumber], vs.[VesselCode], vs.[VesselDescription],
+  lp.[PortCode] AS [LoadPortCode], lp.[PortDescription] AS [LoadPortDescription], dp.[PortCode] AS [DestinationPortCode],
+  dp.[PortDescription] AS [DestinationPortDescription], pa.[PalletId], pa.[PalletNumber], pr.[ProductCode], pr.[ProductDescription],
+  p.[Weight] AS [NettWeight], p.[Weight] AS [PayeLoadWeight], pr.[Weight] AS [ProductWeight], p.[PackedOnDate], 1 AS [Quantity], p.[Weight] AS [Kgs],
+  p.[Weight], pl.[PlantingCode], pl.[SMUTCertNumber], ISNULL(pt.[TareWeight], 0) AS [TareWeight], m.[MarketerCode], m.[MarketerDescription],
+  s.[SupplierCode], s.[SupplierDescription], mk.[MarketCode], mk.[MarketDescription], pd.[ProduceCode], pd.[ProduceDescription], o.[ExportPermitNumber]
+FROM [dbo].[DespatchPack] dpk
+  INNER JOIN [dbo].[Despatch] d ON d.[DespatchID] = dpk.[DespatchId]
+  INNER JOIN [dbo].[Pack] p ON p.[PackID] = dpk.[PackId]
+  INNER JOIN [dbo].[Pallet] pa ON pa.[PalletId] = dpk.[PalletId]
+  INNER JOIN [dbo].[Product] pr ON pr.[ProductId] = p.[ProductID]
+  INNER JOIN [dbo].[Order] o ON o.[OrderID] = d.[OrderID]
+  LEFT JOIN [dbo].[PalletType] pt ON pt.[PalletTypeID] = pa.[PalletTypeId]
+  LEFT JOIN [dbo].[Produce] pd ON pd.[ProduceId] = pr.[ProduceId]
+  LEFT JOIN [dbo].[PackJob] pj ON pj.[PackJobID] = p.[PackJobID]
+  LEFT JOIN [dbo].[Packrun] prn ON prn.[PackrunId] = pj.[PackrunID]
+  LEFT JOIN [dbo].[Planting] pl ON pl.[PlantingId] = p.[PlantingID]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = pl.[SupplierModuleId]
+  LEFT JOIN [dbo].[Supplier] s ON s.[SupplierId] = sm.[SupplierId]
+  LEFT JOIN [dbo].[Marketer] m ON m.[MarketerId] = o.[MarketerId]
+  LEFT JOIN [dbo].[Market] mk ON mk.[MarketId] = o.[MarketId]
+  LEFT JOIN [dbo].[Vessel] vs ON vs.[VesselId] = o.[VesselId]
+  LEFT JOIN [dbo].[Port] lp ON lp.[PortId] = o.[LoadPortId]
+  LEFT JOIN [dbo].[Port] dp ON dp.[PortId] = o.[PortId]
+WHERE dpk.[DeletedDate] > GETDATE();
 GO

@@ -53,8 +53,8 @@ Public Module OrderDocuments
     End Function
 
     ''' <summary>
-    ''' order-documents &lt;folder&gt;: makes a despatch and writes its order's confirmation, the order's summary and the
-    ''' despatch's pick ticket to the folder as text. Exit 1 if the pick ticket finds no rows.
+    ''' order-documents &lt;folder&gt;: makes a despatch and writes its order's confirmation (printing its rows), the order's
+    ''' summary and the despatch's pick ticket to the folder as text. Exit 1 if the pick ticket finds no rows.
     ''' </summary>
     Public Function OrderDocumentsCommand(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
         If args.Length <> 1 Then
@@ -66,7 +66,12 @@ Public Module OrderDocuments
         despatch.OpenRecord(despatchId).ThrowIfError()
         IO.Directory.CreateDirectory(args(0))
         Console.WriteLine("despatch " & despatchId & ":")
-        Documents.Export(ReportHelper.CreateOrderConfirmationReport(sysArgs, despatch.OrderId, despatchId), IO.Path.Combine(args(0), "order-confirmation.txt"))
+        Dim confirmation As XtraReport = ReportHelper.CreateOrderConfirmationReport(sysArgs, despatch.OrderId, despatchId)
+        Console.WriteLine("order confirmation: product, packs, price, nett weight (the report's rows)")
+        For Each row As DataRow In CType(confirmation.DataSource, DataTable).Rows
+            Console.WriteLine("{0}, {1:0}, {2:0.00}, {3:0.0}", row("ProductDescription"), row("PackQuantity"), row("PricePerUnit"), row("NettWeight"))
+        Next
+        Documents.Export(confirmation, IO.Path.Combine(args(0), "order-confirmation.txt"))
         Documents.Export(ReportHelper.CreateOrderSummaryReport(sysArgs, despatch.OrderId), IO.Path.Combine(args(0), "order-summary.txt"))
         Dim pickTicket As XtraReport = ReportHelper.CreatePickTicketReport(sysArgs, despatchId)
         If pickTicket Is Nothing Then

@@ -84,9 +84,10 @@ Public Module OrderDocuments
 
     ''' <summary>
     ''' export-documents &lt;folder&gt;: makes a despatch of a grower's apples shipped on a vessel (the order's vessel, voyage,
-    ''' booking, ports and market, the despatch's container and seal, the export permit, the order inspected today) with the heat treatment settings and
-    ''' 7 inspection days, and writes its bill of lading, the order's heat treatment certificate and its declaration of
-    ''' conformity (the squash exporters' layout) to the folder as text.
+    ''' booking, ports and market, the despatch's container and seal, the export permit, the order inspected today) with
+    ''' the heat treatment settings and 7 inspection days, and writes its bill of lading, the order's heat treatment
+    ''' certificate, statement of conformity (printing its rows) and declaration of conformity (the squash exporters'
+    ''' layouts) to the folder as text.
     ''' </summary>
     Public Function ExportDocuments(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
         If args.Length <> 1 Then
@@ -126,6 +127,12 @@ Public Module OrderDocuments
         Console.WriteLine("despatch " & despatchId & ":")
         Documents.Export(ReportHelper.CreateBillofLading(sysArgs, despatchId), IO.Path.Combine(args(0), "bill-of-lading.txt"))
         Documents.Export(ReportHelper.CreateHeatTreatmentCertificateReport(sysArgs, despatch.OrderId), IO.Path.Combine(args(0), "heat-treatment-certificate.txt"))
+        Dim statement As XtraReport = ReportHelper.CreateStatementOfConformity(sysArgs, despatch.OrderId)
+        Console.WriteLine("statement of conformity: grower, tonnes, pallets (the report's rows)")
+        For Each row As DataRow In CType(statement.DataSource, DataTable).Rows
+            Console.WriteLine("{0}, {1}, {2}", row("SupplierCode"), row("Weight"), row("PalletNumber"))
+        Next
+        Documents.Export(statement, IO.Path.Combine(args(0), "statement-of-conformity.txt"))
         ' The declaration of conformity is the squash exporters' document (their layout, AppRegistry's UseBrasaZaquashDocuments).
         Dim squashDocuments As Boolean = Registry.AppReg(sysArgs).UseBrasaZaquashDocuments
         Registry.AppReg(sysArgs).UseBrasaZaquashDocuments = True

@@ -6899,3 +6899,20 @@ FROM [dbo].[DespatchPack] dpk
   LEFT JOIN [dbo].[Port] dp ON dp.[PortId] = o.[PortId]
 WHERE dpk.[DeletedDate] > GETDATE();
 GO
+-- issue 36 / 016 ReportHelper.CreateStatementOfConformity (vw_StatementOfConformity.FetchReportData sums it per grower):
+-- one row a pallet and grower (the planting's supplier) despatched on an order, with the order's marketer and the
+-- weight of the grower's packs on the pallet.
+CREATE VIEW [dbo].[vw_StatementOfConformity] AS
+SELECT o.[OrderID], o.[OrderNumber], m.[MarketerDescription], pa.[PalletNumber], SUM(p.[Weight]) AS [Weight], s.[SupplierCode]
+FROM [dbo].[DespatchPack] dpk
+  INNER JOIN [dbo].[Despatch] d ON d.[DespatchID] = dpk.[DespatchId]
+  INNER JOIN [dbo].[Order] o ON o.[OrderID] = d.[OrderID]
+  INNER JOIN [dbo].[Pack] p ON p.[PackID] = dpk.[PackId]
+  INNER JOIN [dbo].[Pallet] pa ON pa.[PalletId] = dpk.[PalletId]
+  LEFT JOIN [dbo].[Marketer] m ON m.[MarketerId] = o.[MarketerId]
+  LEFT JOIN [dbo].[Planting] pl ON pl.[PlantingId] = p.[PlantingID]
+  LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = pl.[SupplierModuleId]
+  LEFT JOIN [dbo].[Supplier] s ON s.[SupplierId] = sm.[SupplierId]
+WHERE dpk.[DeletedDate] > GETDATE()
+GROUP BY o.[OrderID], o.[OrderNumber], m.[MarketerDescription], pa.[PalletNumber], s.[SupplierCode];
+GO

@@ -101,7 +101,8 @@ Public Class OrderDocumentsTests
 
     <Fact>
     Public Sub TheExportDocumentsShowTheShipmentAndTheDeclarationItsMarket()
-        Assert.Equal(0, OrderDocuments.ExportDocuments(_sysArgs, {_folder}))
+        Dim output = Printed(Function() OrderDocuments.ExportDocuments(_sysArgs, {_folder}))
+        Assert.Contains(output, Function(l) Regex.IsMatch(l, "^G\d+, 0[.,]075, 9\d+$"))
         Dim billOfLading As String = File.ReadAllText(Path.Combine(_folder, "bill-of-lading.txt"))
         Assert.Contains("6" & vbTab & "________" & vbTab & "Apples 12.5 kg carton", billOfLading)
         Assert.Contains("Keep at 1 C", billOfLading)

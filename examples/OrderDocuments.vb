@@ -54,7 +54,8 @@ Public Module OrderDocuments
 
     ''' <summary>
     ''' order-documents &lt;folder&gt;: makes a despatch and writes its order's confirmation (printing its rows), the order's
-    ''' summary and the despatch's pick ticket to the folder as text. Exit 1 if the pick ticket finds no rows.
+    ''' summary, the despatch's sale confirmation and its pick ticket to the folder as text. Exit 1 if the pick ticket
+    ''' finds no rows.
     ''' </summary>
     Public Function OrderDocumentsCommand(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
         If args.Length <> 1 Then
@@ -73,6 +74,7 @@ Public Module OrderDocuments
         Next
         Documents.Export(confirmation, IO.Path.Combine(args(0), "order-confirmation.txt"))
         Documents.Export(ReportHelper.CreateOrderSummaryReport(sysArgs, despatch.OrderId), IO.Path.Combine(args(0), "order-summary.txt"))
+        Documents.Export(ReportHelper.CreateSalesConfirmationReport(sysArgs, despatch), IO.Path.Combine(args(0), "sale-confirmation.txt"))
         Dim pickTicket As XtraReport = ReportHelper.CreatePickTicketReport(sysArgs, despatchId)
         If pickTicket Is Nothing Then
             Console.Error.WriteLine("no pick ticket: the despatch has no rows")

@@ -6916,3 +6916,32 @@ FROM [dbo].[DespatchPack] dpk
 WHERE dpk.[DeletedDate] > GETDATE()
 GROUP BY o.[OrderID], o.[OrderNumber], m.[MarketerDescription], pa.[PalletNumber], s.[SupplierCode];
 GO
+-- issue 36 / 016 ReportHelper.CreateSalesConfirmationReport (the SELRETOR sale confirmation of a despatch): a row per
+-- order line despatched, Weight its quantity times the product's weight, with the ship-to address (the despatch's),
+-- the warehouse (its source facility and the facility's address), the carrier (local transport company), the shipper
+-- (the order's marketer), the order's trader, payment method and terms.
+CREATE VIEW [dbo].[vw_OrderConfirmationDespatchDoc] AS
+SELECT d.[DespatchID], d.[DespatchRef], d.[DespatchDate] AS [ShipDate], d.[EstimatedArrivalDate], d.[EstimatedArrivalDate] AS [DeliveryDate],
+  o.[OrderID], o.[OrderNumber], o.[OrderDate], o.[PONumber], o.[DeliveryDocketNumber], o.[PaymentTerms], pm.[PaymentMethodDescription],
+  c.[CustomerCode], c.[CustomerDescription], tr.[TraderCode], tr.[TraderDescription], t.[TransportCompanyCode] AS [CarrierCode],
+  t.[TransportCompanyDescription] AS [CarrierDescription], m.[MarketerCode] AS [ShipperCode], m.[MarketerDescription] AS [ShipperDescription],
+  da.[StreetNumber] AS [ShipStreetNum], da.[StreetRoad] AS [ShipRoad], da.[Suburb] AS [ShipSuburb], da.[CityTown] AS [ShipTown],
+  da.[Country] AS [ShipCountry], da.[PostalCode] AS [ShipPostalCode], f.[FacilityCode] AS [WhrseCode], f.[FacilityDescription] AS [WhrseDescription],
+  f.[Phone], fa.[StreetNumber] AS [WhrseStreetNum], fa.[StreetRoad] AS [WhrseRoad], fa.[Suburb] AS [WhrseSuburb], fa.[CityTown] AS [WhrseCity],
+  fa.[Country] AS [WhrseCountry], fa.[PostalCode] AS [WhrsePostalCode], d.[TransportTemp], d.[CarrierConfirmationComments], d.[PickTicketComments],
+  pr.[ProductDescription], b.[BrandCode], pr.[ProductOf], ol.[Quantity], ol.[Quantity] * pr.[Weight] AS [Weight], ol.[PricePerUnit]
+FROM [dbo].[OrderLine] ol
+  INNER JOIN [dbo].[Despatch] d ON d.[DespatchID] = ol.[DespatchId]
+  INNER JOIN [dbo].[Order] o ON o.[OrderID] = ol.[OrderID]
+  INNER JOIN [dbo].[Product] pr ON pr.[ProductId] = ol.[ProductID]
+  LEFT JOIN [dbo].[Brand] b ON b.[BrandId] = pr.[BrandID]
+  LEFT JOIN [dbo].[Customer] c ON c.[CustomerID] = o.[CustomerID]
+  LEFT JOIN [dbo].[Trader] tr ON tr.[TraderId] = o.[TraderId]
+  LEFT JOIN [dbo].[Marketer] m ON m.[MarketerId] = o.[MarketerId]
+  LEFT JOIN [dbo].[PaymentMethod] pm ON pm.[PaymentMethodID] = o.[PaymentMethodId]
+  LEFT JOIN [dbo].[EntityAddress] da ON da.[EntityAddressId] = d.[EntityAddressID]
+  LEFT JOIN [dbo].[TransportCompany] t ON t.[TransportCompanyId] = d.[LocalTransportCompanyID]
+  LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = d.[SourceFacilityId]
+  LEFT JOIN [dbo].[EntityAddress] fa ON fa.[EntityId] = f.[EntityId]
+WHERE ol.[DeletedDate] > GETDATE();
+GO

@@ -84,13 +84,14 @@ Public Class OrderDocumentsTests
     End Sub
 
     <Fact>
-    Public Sub TheOrderConfirmationSummaryAndPickTicketShowTheOrderLineAndShipTo()
+    Public Sub TheOrderConfirmationsSummaryAndPickTicketShowTheOrderLineAndShipTo()
         Dim output = Printed(Function() OrderDocuments.OrderDocumentsCommand(_sysArgs, {_folder}))
         Assert.Contains("Apples 12.5 kg, 6, 24.00, 75.0", output)
         Dim summary As String = File.ReadAllText(Path.Combine(_folder, "order-summary.txt"))
         Assert.Contains("Apples 12.5 kg" & vbTab & "6.0000", summary)
         Assert.Contains("Number of Orders:" & vbTab & "1" & vbTab & "Number of Order Lines:" & vbTab & "1", summary)
         Assert.Contains(File.ReadAllLines(Path.Combine(_folder, "pick-ticket.txt")), Function(l) l.Trim() = "12 Market Road")
+        Assert.Contains(File.ReadAllLines(Path.Combine(_folder, "sale-confirmation.txt")), Function(l) l.EndsWith("144.00"))
     End Sub
 
     <Fact>

@@ -256,6 +256,8 @@ Public Class DorleZaConstants
     ''' rolls it up, and whose packs it despatches onto their trans pack's pallet as an OutstoreUnallocateDespatch.
     ''' UndespatchRollUpPallet, which CreateAndDespatchRollUpPallet reads as TrolleyDespatchReversal (such pallets taken back), is
     ''' the UndespatchPallet that undespatches them and their packs in the same handler.
+    ''' MixPallet (Pallet.ApplyAllowMixedMaterials, the tablet's allow-mixed switch) is the AllowMixedMaterial that Process
+    ''' sends to Process_AllowMixedMaterials.
     ''' </summary>
     Public Enum TransTypeIndex
         ActivatePack = 100
@@ -378,7 +380,7 @@ Public Class DorleZaConstants
         ManuallyReceiptPalletsAtReceiptOrHub = 210
         MarketAdjustment = 211
         MarketAdjustmentDeletion = 212
-        MixPallet = 213
+        MixPallet = AllowMixedMaterial
         MoveDespatch = 214
         MovedPallet = 215
         MovePacks = 216

@@ -6639,8 +6639,17 @@ FROM [dbo].[PackrunToGrader]
   INNER JOIN [dbo].[Grader] ON Grader.GraderId = PackrunToGrader.GraderId;
 GO
 -- #18 WastePack: the waste pallet, AppReg's WastePalletId (-2 unless set), to which ReworkRun.ProcessReworkOperation moves
--- a wasted pack and whose packs Pallet.MovePacksToPallet takes without status checks.
-INSERT INTO [dbo].[Pallet] ([PalletId], [PalletNumber], [FullPalletNumber]) VALUES (-2, 'Waste', 'Waste');
+-- a wasted pack of any product (so it allows mixed material) and whose packs Pallet.MovePacksToPallet takes without status checks.
+INSERT INTO [dbo].[Pallet] ([PalletId], [PalletNumber], [FullPalletNumber], [AllowMixedMaterial]) VALUES (-2, 'Waste', 'Waste', 1);
+GO
+-- issue 37 / bin receipting (the data service's CreateReceiptedBinUnits: InwardsReceipt.ReceiptPalletToFacility receipts the rows of
+-- Pallet.FetchDataForReceiptTransaction, which joins the packaging material of a bin's handling unit and bin type, and its
+-- returnData is InwardsReceipt.LoadInwardsReceiptDetails, which joins a receipt's source facility, pick gang and intended run
+-- type): the -1 rows, the ids of none, as a bin type or handling unit with no packaging material and a grower's receipt leave them
+INSERT INTO [dbo].[PackagingMaterial] ([PackagingMaterialId], [PackagingMaterialCode], [PackagingMaterialDescription]) VALUES (-1, 'N/A', 'N/A');
+INSERT INTO [dbo].[Facility] ([FacilityId], [FacilityCode], [FacilityDescription]) VALUES (-1, 'N/A', 'N/A');
+INSERT INTO [dbo].[PickGang] ([PickGangId], [PickGangCode], [PickGangDescription]) VALUES (-1, 'N/A', 'N/A');
+INSERT INTO [dbo].[IntendedRunType] ([IntendedRunTypeId], [IntendedRunTypeCode], [IntendedRunTypeDescription]) VALUES (-1, 'N/A', 'N/A');
 GO
 -- issue 24, BusinessCentralExport's purchase orders (010 BcPurchaseOrder): a purchase order's header rows (one per
 -- purchase order line, filtered on UnitPrice) with its receipt's supplier (and the production company of the

@@ -16,7 +16,7 @@ Public Class MobileResponseModel
     Public Sub New(methodResult As IMethodResult)
 
         Result = methodResult.IsSuccessful
-        ErrorMessage = ErrorMessage
+        ErrorMessage = methodResult.ErrorMessage
         ' Validation messages are joined one per line, and a line break separates them from
         ' any message already present.
         If methodResult.ValidationErrors.Count > 0 Then

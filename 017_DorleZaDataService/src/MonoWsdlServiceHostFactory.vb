@@ -2,6 +2,8 @@
 ' Mono's WCF exports a DataSet, which seven operations pass, into a schema with no target namespace,
 ' and its ?wsdl handler then fails on that missing namespace (ArgumentNullException in HttpGetWsdl).
 ' Once the host is open, this gives that schema, and the imports of it, the empty namespace.
+' Mono's WCF also serves every call of a basicHttpBinding service with one service object, where IIS gives each call
+' its own; the host here does as IIS does (PerCall).
 Imports System.ServiceModel
 Imports System.ServiceModel.Activation
 Imports System.ServiceModel.Description
@@ -14,6 +16,7 @@ Public Class MonoWsdlServiceHostFactory
 
     Public Overrides Function CreateServiceHost(constructorString As String, baseAddresses As Uri()) As ServiceHostBase
         Dim host As New ServiceHost(Compilation.BuildManager.GetType(constructorString, True), baseAddresses)
+        host.Description.Behaviors.Find(Of ServiceBehaviorAttribute)().InstanceContextMode = InstanceContextMode.PerCall
         AddHandler host.Opened, Sub() NameNoNamespaceSchemas(host.Extensions.Find(Of ServiceMetadataExtension)())
         Return host
     End Function

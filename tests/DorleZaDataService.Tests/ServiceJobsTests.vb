@@ -16,7 +16,7 @@ Public Class ServiceJobsTests
     Public Sub New(fixture As ServiceJobsFixture)
         _f = fixture
         _service = fixture.Client(Of IPrintingService)("PrintingService.svc")
-        ' Each job runs as a device's does, after its user's login (a refused login leaves the service without a user).
+        ' Each job runs as a device's does, after its user's login.
         _service.LoginToFreshPackRequest("admin", "admin", "", 0, "")
     End Sub
 

@@ -1,12 +1,11 @@
 Imports DorleZa.BusinessObjects
 Imports DorleZaDataService
-Imports Torvovia.Interfaces
 Imports Xunit
 
 ''' <summary>
 ''' Faults seen by use of the hosted data service (issue 37): a refused login and the next device's write, the tablet's
-''' error text, a mixed pallet, a second product wasted, and a bin whose bin type and handling unit have no packaging
-''' material; each over SOAP on rows made for it in the hosted service's catalog.
+''' error text, a mixed pallet, a second product wasted, and a bin whose bin type has no packaging material; each over
+''' SOAP on rows made for it in the hosted service's catalog.
 ''' </summary>
 Partial Public Class HostedServiceTests
 
@@ -67,11 +66,11 @@ Partial Public Class HostedServiceTests
     End Sub
 
     <Fact>
-    Public Sub ABinOfNoPackagingMaterialIsReceiptedIntoTheFacilityAnsweredAndListedForTipping()
+    Public Sub ABinOfABinTypeOfNoPackagingMaterialIsReceiptedIntoTheFacilityAnsweredAndListedForTipping()
         Dim args = _host.App.SysArgs
         Dim cs As String = $"Data Source=127.0.0.1,1433;Initial Catalog={_host.Catalog};User ID=sa;Password=sa"
         ' A grower's planting harvested into bins of a bin type of no packaging material, whose cards 128000-128009 were
-        ' printed by the facility's packer (code 12); the inwards product's handling unit has no packaging material either.
+        ' printed by the facility's packer (code 12).
         Dim grower As New Supplier(args) With {.SupplierCode = "G8", .DescriptionField = "Grower Eight"}
         HostedServiceFixture.Succeeded(grower.SaveRecord())
         Dim block As New SupplierModule(args) With {.SupplierId = CInt(grower.ID), .SupplierModuleCode = "M8", .SupplierModuleDescription = "Block eight"}
@@ -91,7 +90,9 @@ Partial Public Class HostedServiceTests
         product.BrandId = ServiceJobsFixture.InsertOn(cs, "Brand", "BrandCode, BrandDescription", "B8", "Brand eight")
         product.ProductSizeId = ServiceJobsFixture.InsertOn(cs, "ProductSize", "ProduceId, ProductSizeCode, ProductSizeDescription", product.ProduceId, "BIN", "Bin")
         product.GradeId = ServiceJobsFixture.InsertOn(cs, "Grade", "GradeCode, GradeDescription", "FLD", "Field run")
-        Dim unit As New HandlingUnit(args) With {.HandlingUnitCode = "BULK8", .DescriptionField = "Bulk"}
+        Dim liner As New PackagingMaterial(args) With {.PackagingMaterialCode = "LINER8", .PackagingMaterialDescription = "Bin liner"}
+        HostedServiceFixture.Succeeded(liner.SaveRecord())
+        Dim unit As New HandlingUnit(args) With {.HandlingUnitCode = "BULK8", .DescriptionField = "Bulk", .PackagingMaterialId = CInt(liner.ID)}
         HostedServiceFixture.Succeeded(unit.SaveRecord())
         product.HandlingUnitId = CInt(unit.ID)
         HostedServiceFixture.Succeeded(product.SaveRecord())

@@ -218,6 +218,14 @@ namespace DevExpress.XtraReports.UI
             return null;
         }
 
+        // Whether the row holds a field of that name: a column (a held column gives its value or DBNull), a key or a property.
+        public static bool Holds(object row, string name)
+        {
+            if (AsDataRow(row) != null) return Value(row, name) != null;
+            if (row is IDictionary<string, object> dict) return Suffixes(name.Trim()).Any(dict.ContainsKey);
+            return row != null && Suffixes(name.Trim()).Any(n => TypeDescriptor.GetProperties(row).Find(n.Split('.')[0], true) != null);
+        }
+
         static IEnumerable<string> Suffixes(string name)
         {
             var parts = name.Split('.');
@@ -432,12 +440,22 @@ namespace DevExpress.XtraReports.UI
                 case XRPictureBox _: case XRLine _: case XRShape _: case XRChart _: case XRCrossBandControl _:
                     lines = null;
                     break;
+                case XRLabel _:
+                    lines = new List<string> { EmbedFields(c.Text ?? "", row) };
+                    break;
                 default:
                     lines = new List<string> { c.Text ?? "" };
                     break;
             }
             c.OnAfterPrint();
             return lines;
+        }
+
+        // A label's or cell's embedded fields: each [Name] of its text that the row holds gives way to the row's value.
+        string EmbedFields(string text, object row)
+        {
+            if (row == null || text.IndexOf('[') < 0) return text;
+            return System.Text.RegularExpressions.Regex.Replace(text, @"\[([^\[\]]+)\]", m => DataRows.Holds(row, m.Groups[1].Value) ? Format(null, FieldValue(row, m.Groups[1].Value)) : m.Value);
         }
 
         static string Format(string format, object value, string nullText = null)

@@ -245,7 +245,7 @@ Public Class AnzBankingExport
         If String.IsNullOrEmpty(row.NzStr("OriginatorName")) OrElse row.NzStr("OriginatorName") = "N/A" Then
             If String.IsNullOrEmpty(row.NzStr("GroupingOriginatorName")) Then
                 result = result & String.Format("Originator name not set for online banking codes {0}.{1}", _
-                                                row.Item("OnlineBankingCode"), vbCrLf)
+                                                row.Item("BankingCode"), vbCrLf)
             End If
         End If
         Return result

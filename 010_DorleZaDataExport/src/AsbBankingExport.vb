@@ -204,7 +204,7 @@ Public Class AsbBankingExport
         If String.IsNullOrEmpty(row.NzStr("OriginatorName")) OrElse
             row.NzStr("OriginatorName") = "N/A" Then
             If String.IsNullOrEmpty(row.NzStr("GroupingOriginatorName")) Then
-                bankError &= $"Originator name not set for online banking codes {row("OnlineBankingCode")}.{vbCrLf}"
+                bankError &= $"Originator name not set for online banking codes {row("BankingCode")}.{vbCrLf}"
             End If
         End If
 

@@ -270,7 +270,7 @@ Public Class BnzBankingExport
         If String.IsNullOrEmpty(row.NzStr("OriginatorName")) OrElse row.NzStr("OriginatorName") = "N/A" Then
             If String.IsNullOrEmpty(row.NzStr("GroupingOriginatorName")) Then
                 strError &= String.Format("Originator name not set for online banking codes {0}.{1}",
-                                           row.Item("OnlineBankingCode"), vbCrLf)
+                                           row.Item("BankingCode"), vbCrLf)
             End If
         End If
 

@@ -20,6 +20,7 @@ Public Module Payments
             Console.Error.WriteLine("usage: payment <pricing.csv>")
             Return 2
         End If
+        Dim lines = IO.File.ReadAllLines(args(0)).Where(Function(l) l.Trim().Length > 0).ToList()
         Dim stamp As String = Now.ToString("MMddHHmmss")
         Dim groupId = PackingLine.Insert(sysArgs, "PaymentGroup", "PaymentGroupCode", "GRP" & stamp, "PaymentGroupDescription", "Growers")
         Dim accountId = PackingLine.Insert(sysArgs, "PaymentAccount", "PaymentAccountCode", "ACC" & stamp, "PaymentAccountDescription", "Grower " & stamp, "PaymentGroupId", groupId, "IncludeInwardsReceipts", 1)
@@ -29,7 +30,6 @@ Public Module Payments
 
         ' The pricing rows, each for the grower's account, planting and receipt.
         Dim pricing As New DataTable()
-        Dim lines = IO.File.ReadAllLines(args(0)).Where(Function(l) l.Trim().Length > 0).ToList()
         For Each column In lines(0).Split(","c)
             pricing.Columns.Add(column.Trim(), If(column.Trim().EndsWith("Id"), GetType(Integer), GetType(Decimal)))
         Next

@@ -76,7 +76,12 @@ Public Module Program
         End If
         NotificationRegistry.Register(app)
 
-        Return Commands(args(0))(app.SysArgs, args.Skip(1).ToArray())
+        Try
+            Return Commands(args(0))(app.SysArgs, args.Skip(1).ToArray())
+        Catch ex As Exception
+            Console.Error.WriteLine(ex.Message)
+            Return 1
+        End Try
     End Function
 
 End Module

@@ -229,7 +229,7 @@ Public Module WebApi
 
     ''' <summary>
     ''' The facility of that code, made when missing, with a packer of that code (pallets and packs are numbered by the
-    ''' facility's packer; packing codes, two digits, are unique: 20 and up here).
+    ''' facility's packer; packing codes, two digits, are unique: the first free one of 20 and up here).
     ''' </summary>
     Friend Function ExampleFacility(ByVal sysArgs As ISystemArguments, ByVal code As String) As Facility
         Dim facility As New Facility(sysArgs)
@@ -239,7 +239,8 @@ Public Module WebApi
             facility.FacilityDescription = "Site " & code
         End If
         If facility.PackerId <= 0 Then
-            Dim packingCode = (20 + CInt(sysArgs.Db.ExecuteScalar(sysArgs.Db.GetSqlStringCommand("SELECT COUNT(*) FROM Packer")))).ToString()
+            Dim taken = sysArgs.Db.ExecuteDataSet(sysArgs.Db.GetSqlStringCommand("SELECT PackerPackingCode FROM Packer")).Tables(0).Rows.Cast(Of DataRow)().Select(Function(r) r(0).ToString().Trim()).ToList()
+            Dim packingCode = Enumerable.Range(20, 80).Select(Function(n) n.ToString()).First(Function(c) Not taken.Contains(c))
             Dim packer As New Packer(sysArgs) With {.PackerCode = code, .PackerDescription = code & " line", .PackerPackingCode = packingCode,
                 .NextUniquePackNumber = 1, .NextUniquePalletNumber = 1, .BatchCreationRuleId = BatchCreationRule.BatchCreationRuleIndex.BatchPerPlanting}
             If Saved(packer.SaveRecord()) Then facility.PackerId = CInt(packer.ID)

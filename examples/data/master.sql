@@ -116,8 +116,8 @@ GO
 INSERT INTO [dbo].[PackJob] ([PackrunID], [ProductID], [PackedOnDate])
 SELECT r.[PackrunId], p.[ProductId], '20261203' FROM [dbo].[Packrun] r, [dbo].[Product] p WHERE r.[PackrunCode] = 'R2001' AND p.[ProductCode] = 'APL-80'
 GO
-INSERT INTO [dbo].[Pallet] ([PalletNumber], [PalletStatusId], [PalletTypeId], [ProductId])
-SELECT '880000201', 3, t.[PalletTypeID], p.[ProductId] FROM [dbo].[PalletType] t, [dbo].[Product] p WHERE t.[PalletTypeCode] = 'B' AND p.[ProductCode] = 'APL-80'
+INSERT INTO [dbo].[Pallet] ([PalletNumber], [FullPalletNumber], [PalletStatusId], [PalletTypeId], [ProductId])
+SELECT '880000201', '880000201', 3, t.[PalletTypeID], p.[ProductId] FROM [dbo].[PalletType] t, [dbo].[Product] p WHERE t.[PalletTypeCode] = 'B' AND p.[ProductCode] = 'APL-80'
 GO
 INSERT INTO [dbo].[Pack] ([PackNumber], [PackStatusID], [ProductID], [PackJobID], [PlantingID], [PalletID], [Weight], [PackedOnDate], [HarvestDate])
 SELECT n.[N], 3, j.[ProductID], j.[PackJobID], r.[PlantingId], pa.[PalletId], 18.5, '20261203', '20261202'

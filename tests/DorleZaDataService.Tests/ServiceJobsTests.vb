@@ -634,8 +634,7 @@ Public Class ServiceJobsTests
         Dim despatching As DataRow = _service.GetTruckLoadDespatchingList(facilityId, validateSpaces, Today).Rows.Cast(Of DataRow).Single(Function(r) CInt(r("TruckLoadId")) = truckLoadId)
         Assert.Equal(number, despatching("DespatchPalletNumber").ToString())
         Assert.Equal(1, CInt(despatching("IsLoaded")))
-        ' The office printer is a folder, where the report stand-in puts each job (these two reports keep no layout: the
-        ' jobs hold no text).
+        ' The office printer is a folder, where the report stand-in puts each job (PrintedReportTests reads what they hold).
         Dim share As String = IO.Path.Combine(IO.Path.GetTempPath(), "dzprint-" & Guid.NewGuid().ToString("N"))
         IO.Directory.CreateDirectory(share)
         Dim printerId = _f.Insert("Printer", "PrinterCode, PrinterDescription, NetworkShare", "OFFICE", "Office printer", share)

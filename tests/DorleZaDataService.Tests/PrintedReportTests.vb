@@ -5,19 +5,10 @@ Imports Xunit
 ''' <summary>
 ''' The truck load's reports, printed over SOAP by the hosted service (ServiceJobsFixture) to an office printer whose
 ''' network share is a folder, where the report stand-in puts each job as text: their layouts are not kept, so
-''' ReportLayout prints the fields of each row of their data.
+''' ReportLayout prints the fields of each row of their data. Part of ServiceJobsTests, whose site and catalog it shares
+''' (a class of its own would start a second site on the same ports).
 ''' </summary>
-Public Class PrintedReportTests
-    Implements IClassFixture(Of ServiceJobsFixture)
-
-    Private ReadOnly _f As ServiceJobsFixture
-    Private ReadOnly _service As IPrintingService
-
-    Public Sub New(fixture As ServiceJobsFixture)
-        _f = fixture
-        _service = fixture.Client(Of IPrintingService)("PrintingService.svc")
-        _service.LoginToFreshPackRequest("admin", "admin", "", 0, "")
-    End Sub
+Partial Public Class ServiceJobsTests
 
     <Fact>
     Public Sub ATruckLoadsPrintsHoldItsPalletAndPacksAndAnEmptyLoadsDispatchReportIsRefused()

@@ -3993,7 +3993,8 @@ CREATE TABLE [dbo].[Shipment] (
   [ShipmentTypeId] INT DEFAULT -1, [ShippingCompanyId] INT DEFAULT -1, [VesselId] INT DEFAULT -1,
   [LoadPortId] INT DEFAULT -1, [DestinationPortId] INT DEFAULT -1, [BookingRefNo] NVARCHAR(MAX) DEFAULT '',
   [ContainerReleaseNo] NVARCHAR(MAX) DEFAULT '', [WaybillNumber] NVARCHAR(MAX) DEFAULT '',
-  [EstimatedDepartureDate] DATETIME, [EstimatedArrivalDate] DATETIME, [AvailableDate] DATETIME,
+  [EstimatedDepartureDate] DATETIME DEFAULT '20991231', [EstimatedArrivalDate] DATETIME DEFAULT '20991231',
+  [AvailableDate] DATETIME DEFAULT '20991231',
   [Voyage] NVARCHAR(MAX) DEFAULT '', [GardeLinDispatchId] INT DEFAULT -1,
   [DeletedDate] DATETIME DEFAULT '20991231', [CreatedDateTime] DATETIME DEFAULT GETDATE(),
   [ConcurTimeStamp] ROWVERSION NOT NULL
@@ -5892,11 +5893,14 @@ GO
 -- issue 24, GardeLin stock on hand export (010 SohWebApiExport.ExportSohData reads vw_StockOnHandWebApiData, and 008
 -- PalletIndicator.FetchListBySohPallets joins it): a row per pack (Quantity 1) on an in-store pallet (status 1), with
 -- its product, planting, grower (the planting's supplier), the packer of the pack's facility and the pallet's despatch.
--- No table holds a pallet's available markets, so AvailableMarkets is NULL.
+-- AvailableMarkets is the comma list of the codes of the markets that no PalletMarket row ties the pallet to, as
+-- PalletMarket.AddAvailableMarkets gives it (market -1 left out).
 CREATE VIEW [dbo].[vw_StockOnHandWebApiData] AS
 SELECT pa.[PalletId] AS [palletid], pa.[PalletNumber], 1 AS [Quantity], pr.[ProductCode], v.[VarietyCode], pl.[PlantingCode],
   pk.[HarvestDate], sup.[SupplierCode], pt.[PalletTypeCode], pa.[MixedMaterial], pa.[PartPallet], f.[FacilityCode], pa.[FacilityId],
-  pk.[PackedOnDate], NULL AS [AvailableMarkets], pr.[BrandID] AS [BrandId], pr.[GradeId], sup.[MarketerId], pkr.[PackerCode],
+  pk.[PackedOnDate], ISNULL((SELECT STRING_AGG(mk.[MarketCode], ',') FROM [dbo].[Market] mk WHERE mk.[MarketId] <> -1
+    AND mk.[DeletedDate] = '20991231' AND NOT EXISTS (SELECT 1 FROM [dbo].[PalletMarket] pm WHERE pm.[PalletId] = pa.[PalletId]
+    AND pm.[MarketId] = mk.[MarketId] AND pm.[DeletedDate] = '20991231')), '') AS [AvailableMarkets], pr.[BrandID] AS [BrandId], pr.[GradeId], sup.[MarketerId], pkr.[PackerCode],
   pkr.[PackerDescription], pkr.[PackerPackingCode], dp.[DespatchId], pa.[PalletStatusId] AS [PalletStatusID],
   ps.[PalletStatusDescription], sm.[SupplierId], pk.[ProductID] AS [ProductId], pk.[PlantingID] AS [PlantingId],
   pa.[AlternatePalletNumber]
@@ -5927,7 +5931,9 @@ FROM [dbo].[Pallet] pa
 GROUP BY pa.[PalletId], pa.[PalletNumber], src.[PalletNumber], pk.[ProductID], pk.[PlantingID], pk.[HarvestDate], pk.[PackedOnDate];
 GO
 -- issue 24, GardeLin dispatch export (010 DispatchWebApiExport.ExportDispatchData reads vw_DespatchWebApiData for a
--- sale): a row per despatched pack (DespatchPack, Quantity 1) with its despatch, order, customer, delivery address,
+-- sale): a row per pallet line, the despatched packs (DespatchPack) of a pallet, order line, batch, packrun, product, planting,
+-- harvest, pack and best-before date and packing facility, counted (Quantity) and weighed (Weight) as 010's PalletLineDataFetch
+-- counts them, with its despatch, order, customer, delivery address,
 -- order line, pallet, packrun, planting and grower (the planting's supplier), the packer of the pack's facility; the
 -- shipment fields are the order's, the container's the despatch's. ProductLineCode is made as 010's
 -- PalletLineDataFetch makes it; OriginalPalletNumber is the number of the pallet it was made from (Pallet.SourcePalletId).
@@ -5940,7 +5946,7 @@ SELECT d.[DespatchID], d.[OrderID], d.[DespatchRef], d.[DespatchDate], ot.[Order
   prt.[PackrunTypeDescription], pl.[PlantingCode], sup.[SupplierCode] AS [GrowerCode], sup.[SupplierCode], v.[VarietyCode],
   CAST(pk.[BatchId] AS varchar) + '_' + CAST(prn.[PackrunId] AS varchar) + '_' + CAST(pk.[ProductID] AS varchar) + '_'
     + CONVERT(varchar(8), pk.[HarvestDate], 112) + '_' + CONVERT(varchar(8), pk.[PackedOnDate], 112) AS [ProductLineCode],
-  pr.[ProductCode], pk.[PackedOnDate], pk.[BestBeforeDate], 1 AS [Quantity], pk.[Weight], hu.[CountUnitsAtPalletLevel],
+  pr.[ProductCode], pk.[PackedOnDate], pk.[BestBeforeDate], pk.[Quantity], pk.[Weight], hu.[CountUnitsAtPalletLevel],
   pr.[SendToGardeLinAsKg], d.[DeletedDate], sc.[ShippingCompanyName], st.[ShipmentTypeCode], lp.[PortCode] AS [LoadPortCode],
   dpt.[PortCode] AS [DestinationPortCode], d.[EstDepartureDate], d.[EstimatedArrivalDate], vs.[VesselCode], vs.[VesselDescription],
   o.[Voyage], o.[GardeLinConnectionId], pkr.[PackerCode], pk.[HarvestDate], o.[CustomOrderNumber], pk.[ProductID] AS [ProductId],
@@ -5949,15 +5955,22 @@ SELECT d.[DespatchID], d.[OrderID], d.[DespatchRef], d.[DespatchDate], ot.[Order
   d.[TemperatureSetting], d.[VentSetting], o.[BookingRefNo], o.[ExportPermitNumber], d.[HumiditySetting],
   NULL AS [TempRecorderSeperated], ol.[RequestLineId] AS [GardeLinRequestLineId], pat.[PackingAttributeCode],
   prn.[PackrunTypeID], pa.[AlternatePalletNumber]
-FROM [dbo].[DespatchPack] dpk
-  INNER JOIN [dbo].[Despatch] d ON d.[DespatchID] = dpk.[DespatchId]
-  INNER JOIN [dbo].[Pack] pk ON pk.[PackID] = dpk.[PackId]
-  INNER JOIN [dbo].[Pallet] pa ON pa.[PalletId] = dpk.[PalletId]
+FROM (SELECT dpk.[DespatchId], dpk.[PalletId], dpk.[DispatchedOrderLineId], p.[BatchId], pj.[PackrunID], p.[ProductID], p.[PlantingID],
+    p.[HarvestDate], p.[PackedOnDate], p.[BestBeforeDate], p.[FacilityId], CAST(COUNT(p.[PackID]) AS decimal) AS [Quantity],
+    SUM(p.[Weight]) AS [Weight]
+  FROM [dbo].[DespatchPack] dpk
+    INNER JOIN [dbo].[Pack] p ON p.[PackID] = dpk.[PackId]
+    LEFT JOIN [dbo].[PackJob] pj ON pj.[PackJobID] = p.[PackJobID]
+  WHERE dpk.[DeletedDate] = '20991231'
+  GROUP BY dpk.[DespatchId], dpk.[PalletId], dpk.[DispatchedOrderLineId], p.[BatchId], pj.[PackrunID], p.[ProductID], p.[PlantingID],
+    p.[HarvestDate], p.[PackedOnDate], p.[BestBeforeDate], p.[FacilityId]) pk
+  INNER JOIN [dbo].[Despatch] d ON d.[DespatchID] = pk.[DespatchId]
+  INNER JOIN [dbo].[Pallet] pa ON pa.[PalletId] = pk.[PalletId]
   LEFT JOIN [dbo].[Pallet] src ON src.[PalletId] = pa.[SourcePalletId]
   LEFT JOIN [dbo].[PalletType] pt ON pt.[PalletTypeID] = pa.[PalletTypeId]
   LEFT JOIN [dbo].[Order] o ON o.[OrderID] = d.[OrderID]
   LEFT JOIN [dbo].[OrderType] ot ON ot.[OrderTypeID] = o.[OrderTypeID]
-  LEFT JOIN [dbo].[OrderLine] ol ON ol.[OrderLineID] = dpk.[DispatchedOrderLineId]
+  LEFT JOIN [dbo].[OrderLine] ol ON ol.[OrderLineID] = pk.[DispatchedOrderLineId]
   LEFT JOIN [dbo].[Customer] c ON c.[CustomerID] = o.[CustomerID]
   LEFT JOIN [dbo].[Market] mk ON mk.[MarketId] = o.[MarketId]
   LEFT JOIN [dbo].[Marketer] m ON m.[MarketerId] = o.[MarketerId]
@@ -5975,16 +5988,14 @@ FROM [dbo].[DespatchPack] dpk
   LEFT JOIN [dbo].[Product] pr ON pr.[ProductId] = pk.[ProductID]
   LEFT JOIN [dbo].[Variety] v ON v.[VarietyId] = pr.[VarietyId]
   LEFT JOIN [dbo].[HandlingUnit] hu ON hu.[HandlingUnitId] = pr.[HandlingUnitId]
-  LEFT JOIN [dbo].[PackJob] pj ON pj.[PackJobID] = pk.[PackJobID]
-  LEFT JOIN [dbo].[Packrun] prn ON prn.[PackrunId] = pj.[PackrunID]
+  LEFT JOIN [dbo].[Packrun] prn ON prn.[PackrunId] = pk.[PackrunID]
   LEFT JOIN [dbo].[PackrunType] prt ON prt.[PackrunTypeID] = prn.[PackrunTypeID]
   LEFT JOIN [dbo].[PackingAttribute] pat ON pat.[PackingAttributeId] = prn.[PackingAttributeId]
   LEFT JOIN [dbo].[Planting] pl ON pl.[PlantingId] = pk.[PlantingID]
   LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = pl.[SupplierModuleId]
   LEFT JOIN [dbo].[Supplier] sup ON sup.[SupplierId] = sm.[SupplierId]
   LEFT JOIN [dbo].[Facility] pf ON pf.[FacilityId] = pk.[FacilityId]
-  LEFT JOIN [dbo].[Packer] pkr ON pkr.[PackerId] = pf.[PackerId]
-WHERE dpk.[DeletedDate] = '20991231';
+  LEFT JOIN [dbo].[Packer] pkr ON pkr.[PackerId] = pf.[PackerId];
 GO
 -- issue 24, GardeLin pack summary export (010 PackSummaryWebApiExport through PackSummaryWebApiExportDataFetch reads
 -- vw_GardeLinPackrunSummaryData): a packrun's summary per product (PackrunSummary) with its packrun, type, packing
@@ -6665,6 +6676,15 @@ INSERT INTO [dbo].[PackagingMaterial] ([PackagingMaterialId], [PackagingMaterial
 INSERT INTO [dbo].[Facility] ([FacilityId], [FacilityCode], [FacilityDescription]) VALUES (-1, 'N/A', 'N/A');
 INSERT INTO [dbo].[PickGang] ([PickGangId], [PickGangCode], [PickGangDescription]) VALUES (-1, 'N/A', 'N/A');
 INSERT INTO [dbo].[IntendedRunType] ([IntendedRunTypeId], [IntendedRunTypeCode], [IntendedRunTypeDescription]) VALUES (-1, 'N/A', 'N/A');
+-- issue 41: the -1 rows of a product with no brand, size or grade (InwardsReceipt.LoadInwardsReceiptData joins them), and of
+-- a sale with no market, exporter or carrier (010's DispatchDataFetch joins its market and carrier, and vw_DespatchWebApiData
+-- gives their codes to DispatchWebApiExport); Market -1 is the one PalletMarket.AddAvailableMarkets skips
+INSERT INTO [dbo].[Brand] ([BrandId], [BrandCode], [BrandDescription]) VALUES (-1, 'N/A', 'N/A');
+INSERT INTO [dbo].[ProductSize] ([ProductSizeId], [ProductSizeCode], [ProductSizeDescription]) VALUES (-1, 'N/A', 'N/A');
+INSERT INTO [dbo].[Grade] ([GradeId], [GradeCode], [GradeDescription]) VALUES (-1, 'N/A', 'N/A');
+INSERT INTO [dbo].[Market] ([MarketId], [MarketCode], [MarketDescription]) VALUES (-1, 'N/A', 'N/A');
+INSERT INTO [dbo].[Marketer] ([MarketerId], [MarketerCode], [MarketerDescription]) VALUES (-1, 'N/A', 'N/A');
+INSERT INTO [dbo].[TransportCompany] ([TransportCompanyId], [TransportCompanyCode], [TransportCompanyDescription]) VALUES (-1, 'N/A', 'N/A');
 GO
 -- issue 24, BusinessCentralExport's purchase orders (010 BcPurchaseOrder): a purchase order's header rows (one per
 -- purchase order line, filtered on UnitPrice) with its receipt's supplier (and the production company of the

@@ -376,6 +376,7 @@ namespace SqlServerStandIn
                         string r = "IFNULL(" + Tr(args[0], out s1) + ", " + Tr(args[1], out s2) + ")";
                         stringy = s1 || s2; return r;
                     }
+                case "STRING_AGG": need(2); stringy = true; return "GROUP_CONCAT(" + a(0) + " SEPARATOR " + a(1) + ")";
                 case "LEN": need(1); return "CHAR_LENGTH(RTRIM(" + a(0) + "))";
                 case "CHARINDEX": return "LOCATE(" + string.Join(", ", args.Select(Tr)) + ")";
                 case "NEWID": case "NEWSEQUENTIALID": need(0); return "UUID()";

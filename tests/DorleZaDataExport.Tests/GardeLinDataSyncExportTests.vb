@@ -135,6 +135,8 @@ Public Class GardeLinDataSyncExportTests
             Dim batchId = Scalar($"INSERT INTO Batch (BatchCode, PlantingId) VALUES ('B{packrunId}', {plantingId}); SELECT CAST(SCOPE_IDENTITY() AS INT)")
             Scalar($"UPDATE Packrun SET PlantingId = {plantingId}, BatchId = {batchId} WHERE PackrunId = {packrunId}")
             Scalar($"UPDATE Pack SET BatchId = {batchId} WHERE PackID IN (SELECT PackId FROM DespatchPack WHERE DespatchId = {despatchId})")
+            ' A sale of no market (Order.MarketId -1, as an order without market requirements saves it).
+            Scalar($"UPDATE [Order] SET MarketId = -1 WHERE OrderID = {despatch.OrderId}")
             Dim result As IMethodResult
             ' In the culture of a user whose translation is en-NZ (TranslationUtil sets the thread's): the product line
             ' fetch gives its dates as dd/mm/yyyy text for the set's date columns.

@@ -92,6 +92,13 @@ Public Class GardeLinWebApiExportTests
     <Fact>
     Public Sub SohExportPostsEachInStorePalletOfTheConnectionsFacilitiesWithItsLines()
         Dim pallet = DorleZaExamples.WebApi.ExampleStock(_sysArgs, _site.ExampleData, "880101", "PH1")
+        ' The pallet held from market HELD (a PalletMarket row): its available markets are all the others.
+        _sysArgs.Db.ExecuteNonQuery(_sysArgs.Db.GetSqlStringCommand("INSERT INTO Market (MarketCode, MarketDescription) VALUES ('HELD', 'Held'); " &
+            $"INSERT INTO PalletMarket (PalletId, MarketId) SELECT {CInt(pallet.ID)}, MarketId FROM Market WHERE MarketCode = 'HELD'"))
+        Dim others As New List(Of String)
+        For Each row As DataRow In _sysArgs.Db.ExecuteDataSet(_sysArgs.Db.GetSqlStringCommand("SELECT MarketCode FROM Market WHERE MarketId > 0 AND MarketCode <> 'HELD'")).Tables(0).Rows
+            others.Add(CStr(row(0)))
+        Next
 
         Dim result = New SohWebApiExport(_sysArgs).ExportSohData()
 
@@ -103,6 +110,9 @@ Public Class GardeLinWebApiExportTests
         Dim line = sent("PalletLines").Single()
         Assert.Equal({"APL-80", "SUP1", "PH1"}, {CStr(line("ProductLine")("ProductCode")), CStr(line("ProductLine")("Grower")("Code")), CStr(line("ProductLine")("Packhouse")("Code"))})
         Assert.Equal(2D, CDec(line("Quantity")))
+        Assert.NotEmpty(others)
+        Assert.Equal(others.OrderBy(Function(c) c), CStr(sent("AvailableMarkets")).Split(","c).OrderBy(Function(c) c))
+        Assert.Equal(others.OrderBy(Function(c) c), sent("Markets").Select(Function(m) CStr(m("Market")("Code"))).OrderBy(Function(c) c))
         Assert.False(Registry.AppReg(_sysArgs).SohPushInProgress)
     End Sub
 
@@ -134,9 +144,24 @@ Public Class GardeLinWebApiExportTests
                      {"Customer", "Market", "Carrier", "Exporter", "Site"}.Select(Function(k) CStr(sent(k)("Code")))).ToArray())
         Dim container = sent("DispatchContainers").Single()
         Assert.Equal("40RF", CStr(container("ContainerTypeCode")))
-        Dim lines = container("Pallets").Single()("PalletLines")
-        Assert.Equal(2, lines.Count())
-        Assert.All(lines, Sub(l) Assert.Equal({"APL-80", "STD"}, {CStr(l("ProductLine")("Product")("Code")), CStr(l("ProductLine")("ProductionRun")("PackingAttribute"))}))
+        ' The pallet's two packs of one product line are one line of two.
+        Dim line = container("Pallets").Single()("PalletLines").Single()
+        Assert.Equal(2D, CDec(line("Quantity")))
+        Assert.Equal({"APL-80", "STD"}, {CStr(line("ProductLine")("Product")("Code")), CStr(line("ProductLine")("ProductionRun")("PackingAttribute"))})
+    End Sub
+
+    <Fact>
+    Public Sub DispatchExportPostsASaleOfNoMarketExporterOrCarrier()
+        Dim despatchId = DorleZaExamples.WebApi.ExampleDespatch(_sysArgs, _site.ExampleData, "PH1")
+        _sysArgs.Db.ExecuteNonQuery(_sysArgs.Db.GetSqlStringCommand(
+            $"UPDATE [Order] SET MarketId = -1, MarketerId = -1 WHERE OrderID = (SELECT OrderID FROM Despatch WHERE DespatchID = {despatchId}); " &
+            $"UPDATE Despatch SET LocalTransportCompanyID = -1 WHERE DespatchID = {despatchId}"))
+
+        Dim result = New DispatchWebApiExport(_sysArgs).ExportDispatchData(despatchId, CInt(_site.Connection.ID))
+
+        Assert.True(result.Result = IMethodResult.MethodResultStatus.Success, result.ErrorMessage)
+        Dim sent = _site.Posted("dispatch/dispatch").Single().Single()
+        Assert.Equal({"N/A", "N/A", "N/A", "PH1"}, {"Market", "Carrier", "Exporter", "Site"}.Select(Function(k) CStr(sent(k)("Code"))).ToArray())
     End Sub
 
     <Fact>

@@ -161,6 +161,23 @@ Public Class GardeLinWebApiImportTests
     End Sub
 
     <Fact>
+    Public Sub DispatchImportReceivesADispatchOfNoShipment()
+        Dim dispatch = SiteDispatches().Single()
+        dispatch.DispatchNumber = "D5002"
+        dispatch.Shipment = Nothing
+        Dim container = dispatch.DispatchContainers.Single()
+        container.ContainerNumber = "MSKU7654321"
+        container.SohPallets.Single().PalletNumber = "900202"
+        container.SohPallets.Single().Packs.Single().PackNumber = "P900202-1"
+
+        Dim result = New WebApiDispatchJsonImporter(_sysArgs).ProcessImport({dispatch}, _site.Facility("PH1"), Function(c, defaultId) CInt(_site.Facility("PH2").ID))
+
+        Assert.True(result.Result = IMethodResult.MethodResultStatus.Successful, result.ErrorMessage)
+        Assert.Equal(-1, CInt(Scalar("SELECT ShipmentId FROM InwardsReceipt WHERE ExternalLoadRef = 'D5002'")))
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM Pallet WHERE PalletNumber = '900202'")))
+    End Sub
+
+    <Fact>
     Public Sub DispatchImportIsCancelledWhenNoDestinationFacilityIsChosen()
         Dim dispatches = SiteDispatches()
         Dim before = CInt(Scalar("SELECT COUNT(*) FROM InwardsReceipt"))

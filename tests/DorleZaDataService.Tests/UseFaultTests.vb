@@ -4,7 +4,8 @@ Imports Xunit
 
 ''' <summary>
 ''' Faults seen by use of the hosted data service (issue 37): a refused login and the next device's write, the tablet's
-''' error text, a mixed pallet, a second product wasted, and a bin whose bin type has no packaging material; each over
+''' error text, a mixed pallet, a second product wasted, and a bin whose bin type has no packaging material and whose product
+''' has no brand, size or grade (issue 41); each over
 ''' SOAP on rows made for it in the hosted service's catalog.
 ''' </summary>
 Partial Public Class HostedServiceTests
@@ -66,7 +67,7 @@ Partial Public Class HostedServiceTests
     End Sub
 
     <Fact>
-    Public Sub ABinOfABinTypeOfNoPackagingMaterialIsReceiptedIntoTheFacilityAnsweredAndListedForTipping()
+    Public Sub ABinOfABinTypeOfNoPackagingMaterialAndAProductOfNoBrandSizeOrGradeIsReceiptedIntoTheFacilityAnsweredAndListedForTipping()
         Dim args = _host.App.SysArgs
         Dim cs As String = $"Data Source=127.0.0.1,1433;Initial Catalog={_host.Catalog};User ID=sa;Password=sa"
         ' A grower's planting harvested into bins of a bin type of no packaging material, whose cards 128000-128009 were
@@ -87,9 +88,6 @@ Partial Public Class HostedServiceTests
         product.InwardsProduct = True
         product.ProduceId = ServiceJobsFixture.InsertOn(cs, "Produce", "ProduceCode, ProduceDescription", "AP8", "Apples")
         product.VarietyId = ServiceJobsFixture.InsertOn(cs, "Variety", "ProduceId, VarietyCode, VarietyDescription", product.ProduceId, "BR8", "Braeburn")
-        product.BrandId = ServiceJobsFixture.InsertOn(cs, "Brand", "BrandCode, BrandDescription", "B8", "Brand eight")
-        product.ProductSizeId = ServiceJobsFixture.InsertOn(cs, "ProductSize", "ProduceId, ProductSizeCode, ProductSizeDescription", product.ProduceId, "BIN", "Bin")
-        product.GradeId = ServiceJobsFixture.InsertOn(cs, "Grade", "GradeCode, GradeDescription", "FLD", "Field run")
         Dim liner As New PackagingMaterial(args) With {.PackagingMaterialCode = "LINER8", .PackagingMaterialDescription = "Bin liner"}
         HostedServiceFixture.Succeeded(liner.SaveRecord())
         Dim unit As New HandlingUnit(args) With {.HandlingUnitCode = "BULK8", .DescriptionField = "Bulk", .PackagingMaterialId = CInt(liner.ID)}

@@ -287,14 +287,20 @@ Public Module Accounting
                       .lotNo = "L2", .receiptDate = Today.ToString("yyyy-MM-dd"), .itemCategoryCode = "CONSUM"})
     End Sub
 
-    ''' <summary>A customer data mapping for a Business Central posting group, with an entity type and address type of its own.</summary>
+    ''' <summary>A customer data mapping for a Business Central posting group, with entity type Customer and address type Invoice (made where missing).</summary>
     Public Sub MakeCustomerDataMapping(ByVal sysArgs As ISystemArguments, ByVal postingGroup As String)
         Dim existing = New DataMapping(sysArgs).ListAsDataMappingsByDataMappingRecordTypeId(2, Date.Now)
         If existing.Any(Function(x) x.PostingGroup = postingGroup) Then Return
-        Dim entityType As New EntityType(sysArgs) With {.EntityTypeDescription = "Customer"}
-        Check(entityType.SaveRecord())
-        Dim addressType As New EntityAddressType(sysArgs) With {.EntityAddressTypeDescription = "Invoice"}
-        Check(addressType.SaveRecord())
+        Dim entityType As New EntityType(sysArgs)
+        If Not entityType.OpenRecordByEntityTypeDescription("Customer").IsSuccessful Then
+            entityType = New EntityType(sysArgs) With {.EntityTypeDescription = "Customer"}
+            Check(entityType.SaveRecord())
+        End If
+        Dim addressType As New EntityAddressType(sysArgs)
+        If Not addressType.OpenRecordByEntityAddressTypeDescription("Invoice").IsSuccessful Then
+            addressType = New EntityAddressType(sysArgs) With {.EntityAddressTypeDescription = "Invoice"}
+            Check(addressType.SaveRecord())
+        End If
         Check(New DataMapping(sysArgs) With {.DataMappingRecordTypeId = 2, .PostingGroup = postingGroup, .EntityTypeId = CInt(entityType.ID),
             .EntityAddressTypeId = CInt(addressType.ID), .InvoiceAddressTypeId = CInt(addressType.ID)}.SaveRecord())
     End Sub
@@ -454,12 +460,12 @@ Public Module Accounting
     End Function
 
     ''' <summary>
-    ''' A packer, its packhouse and this season (one made, ALRATRA season "A{yy}", unless one holds today), set as the
-    ''' export's packer and season, and
+    ''' A packer, its packhouse and this season (one made, ALRATRA season "A{yy}", unless one holds today, which gets "A{yy}"
+    ''' if it has none), set as the export's packer and season, and
     ''' the ALRATRA settings that the export reads.
     ''' </summary>
     Public Sub UseAlratra(ByVal sysArgs As ISystemArguments, ByVal url As String, ByVal user As String, ByVal password As String, ByVal archiveFolder As String, ByVal stamp As String)
-        Dim packer As New Packer(sysArgs) With {.PackerCode = "PK" & stamp, .PackerDescription = "Packhouse", .PackerPackingCode = CStr(10 + CInt(stamp.Substring(4)) Mod 90),
+        Dim packer As New Packer(sysArgs) With {.PackerCode = "PK" & stamp, .PackerDescription = "Packhouse", .PackerPackingCode = ApplicationLogicExamples.FreePackingCode(sysArgs),
             .NextUniquePackNumber = 1, .NextUniquePalletNumber = 1, .BatchCreationRuleId = BatchCreationRule.BatchCreationRuleIndex.BatchPerPlanting}
         Check(packer.SaveRecord())
         Check(New Facility(sysArgs) With {.FacilityCode = "PH" & stamp, .FacilityDescription = "Packhouse", .PackerId = CInt(packer.ID)}.SaveRecord())
@@ -469,6 +475,10 @@ Public Module Accounting
         current.EndDate(">=") = Today
         If season.OpenRecordByFilterArguments(current).Result <> IMethodResult.MethodResultStatus.Success Then
             season = New Season(sysArgs) With {.SeasonCode = "S" & stamp, .AlratraSeason = "A" & Today.ToString("yy"), .StartDate = Today.AddDays(-30), .EndDate = Today.AddDays(30)}
+            Check(season.SaveRecord())
+        ElseIf season.AlratraSeason = "" Then
+            ' The export refuses packs of a season without one (the GardeLin imports' season 2026 has none).
+            season.AlratraSeason = "A" & Today.ToString("yy")
             Check(season.SaveRecord())
         End If
         IO.Directory.CreateDirectory(archiveFolder)

@@ -436,7 +436,7 @@ Public Module ApplicationLogicExamples
 #Region "Helpers"
 
     ''' <summary>The first two-digit packing code no packer has.</summary>
-    Private Function FreePackingCode(ByVal sysArgs As ISystemArguments) As String
+    Friend Function FreePackingCode(ByVal sysArgs As ISystemArguments) As String
         Dim used = New Packer(sysArgs).ListAsPackersByDeletedDate(New DateTime(1900, 1, 1)).Select(Function(p) p.PackerPackingCode).ToList()
         Return Enumerable.Range(10, 90).Select(Function(n) n.ToString()).First(Function(c) Not used.Contains(c))
     End Function

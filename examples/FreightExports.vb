@@ -138,6 +138,9 @@ Public Module FreightExportExamples
     ''' store first.
     ''' </summary>
     Public Function SohEdiExport(ByVal sysArgs As ISystemArguments, ByVal args() As String) As Integer
+        ' The factory answers Nothing for a format it has no exporter for.
+        Dim exporter As IStockOnHandEDIExport = StockOnHandEDIExportFactory.FetchExporterInstance(sysArgs, CInt(args(0)))
+        If exporter Is Nothing Then Throw New ArgumentException("format is 1 (SyviVik) or 2 (SyviVik with count): " & args(0))
         Directory.CreateDirectory(args(1))
         Dim records = FreightRecords(sysArgs)
         StockPallet(sysArgs, records, "88" & Now.ToString("MMddHHmmss"), PalletStatus.PalletStatusIndex.Instore, PackStatus.PackStatusIndex.Instore)
@@ -147,7 +150,7 @@ Public Module FreightExportExamples
         Dim stock As DataTable = New vw_StockOnHandEDIExportList(sysArgs, Nothing).ListAsDataTable(filter)
 
         Dim before As New HashSet(Of String)(Directory.GetFiles(args(1)))
-        Dim result As IMethodResult = StockOnHandEDIExportFactory.FetchExporterInstance(sysArgs, CInt(args(0))).ExportEDIFile(CInt(args(0)), stock, args(1))
+        Dim result As IMethodResult = exporter.ExportEDIFile(CInt(args(0)), stock, args(1))
         Return Written(sysArgs, result, args(1), before, Nothing, "")
     End Function
 

@@ -21,14 +21,8 @@ Public Module Payments
             Return 2
         End If
         Dim lines = IO.File.ReadAllLines(args(0)).Where(Function(l) l.Trim().Length > 0).ToList()
-        Dim stamp As String = Now.ToString("MMddHHmmss")
-        Dim groupId = PackingLine.Insert(sysArgs, "PaymentGroup", "PaymentGroupCode", "GRP" & stamp, "PaymentGroupDescription", "Growers")
-        Dim accountId = PackingLine.Insert(sysArgs, "PaymentAccount", "PaymentAccountCode", "ACC" & stamp, "PaymentAccountDescription", "Grower " & stamp, "PaymentGroupId", groupId, "IncludeInwardsReceipts", 1)
-        Dim moduleId = PackingLine.Insert(sysArgs, "SupplierModule", "SupplierModuleCode", "M" & stamp, "SupplierModuleDescription", "Block A")
-        Dim plantingId = PackingLine.Insert(sysArgs, "Planting", "SupplierModuleId", moduleId, "PlantingCode", "PL" & stamp)
-        Dim receiptId = PackingLine.Insert(sysArgs, "InwardsReceipt", "InwardsReceiptNumber", "R" & stamp)
 
-        ' The pricing rows, each for the grower's account, planting and receipt.
+        ' The pricing rows, read before the grower is made; then each is for the grower's account, planting and receipt.
         Dim pricing As New DataTable()
         For Each column In lines(0).Split(","c)
             pricing.Columns.Add(column.Trim(), If(column.Trim().EndsWith("Id"), GetType(Integer), GetType(Decimal)))
@@ -37,7 +31,16 @@ Public Module Payments
             pricing.Columns.Add(column, GetType(Integer))
         Next
         For Each line In lines.Skip(1)
-            Dim row = pricing.Rows.Add(line.Split(","c).Select(Function(v) CObj(v.Trim())).ToArray())
+            pricing.Rows.Add(line.Split(","c).Select(Function(v) CObj(v.Trim())).ToArray())
+        Next
+
+        Dim stamp As String = Now.ToString("MMddHHmmss")
+        Dim groupId = PackingLine.Insert(sysArgs, "PaymentGroup", "PaymentGroupCode", "GRP" & stamp, "PaymentGroupDescription", "Growers")
+        Dim accountId = PackingLine.Insert(sysArgs, "PaymentAccount", "PaymentAccountCode", "ACC" & stamp, "PaymentAccountDescription", "Grower " & stamp, "PaymentGroupId", groupId, "IncludeInwardsReceipts", 1)
+        Dim moduleId = PackingLine.Insert(sysArgs, "SupplierModule", "SupplierModuleCode", "M" & stamp, "SupplierModuleDescription", "Block A")
+        Dim plantingId = PackingLine.Insert(sysArgs, "Planting", "SupplierModuleId", moduleId, "PlantingCode", "PL" & stamp)
+        Dim receiptId = PackingLine.Insert(sysArgs, "InwardsReceipt", "InwardsReceiptNumber", "R" & stamp)
+        For Each row As DataRow In pricing.Rows
             row("PaymentAccountId") = accountId
             row("PlantingId") = plantingId
             row("InwardsReceiptId") = receiptId

@@ -93,32 +93,44 @@ Public Module SftpExamples
         Return 0
     End Function
 
-    ''' <summary>A finalised despatch of one order line from facility PH1 (its entity's despatch address) to the ALDI customer.</summary>
+    ''' <summary>
+    ''' A finalised despatch of one order line from facility PH1 (its entity's despatch address) to the ALDI customer. Entity
+    ''' and facility PH1 (which receipt-import and gardelin-connect make without an entity), order unit type CTN and product
+    ''' group APL are used where they stand and made where they are missing.
+    ''' </summary>
     Private Sub MakeDespatch(ByVal sysArgs As ISystemArguments, ByVal despatchRef As String)
         Dim customer As Customer = ExampleCustomer(sysArgs)
         Dim entity As New Entity(sysArgs)
-        entity.AddNew()
-        entity.EntityCode = "PH1"
-        entity.EntityName = "Packhouse One"
-        entity.SaveRecord().ThrowIfError()
-        NewAddress(sysArgs, CInt(entity.ID), "PH1", "12", "Orchard Road", "Packtown")
+        If Not entity.OpenRecordByEntityCode("PH1").IsSuccessful Then
+            entity.AddNew()
+            entity.EntityCode = "PH1"
+            entity.EntityName = "Packhouse One"
+            entity.SaveRecord().ThrowIfError()
+            NewAddress(sysArgs, CInt(entity.ID), "PH1", "12", "Orchard Road", "Packtown")
+        End If
         Dim customerAddress As EntityAddress = NewAddress(sysArgs, customer.EntityId, "DC1", "1", "Distribution Drive", "Storeville")
         Dim site As New Facility(sysArgs)
-        site.AddNew()
-        site.FacilityCode = "PH1"
-        site.FacilityDescription = "Packhouse One"
-        site.EntityId = CInt(entity.ID)
-        site.EdiName = "DZ"
+        If Not site.OpenRecordByFacilityCode("PH1").IsSuccessful Then
+            site.AddNew()
+            site.FacilityCode = "PH1"
+            site.FacilityDescription = "Packhouse One"
+        End If
+        If site.EntityId <= 0 Then site.EntityId = CInt(entity.ID)
+        If site.EdiName = "" Then site.EdiName = "DZ"
         site.SaveRecord().ThrowIfError()
         Dim unitType As New OrderUnitType(sysArgs)
-        unitType.AddNew()
-        unitType.OrderUnitTypeCode = "CTN"
-        unitType.SaveRecord().ThrowIfError()
+        If Not unitType.OpenRecordByOrderUnitTypeCode("CTN").IsSuccessful Then
+            unitType.AddNew()
+            unitType.OrderUnitTypeCode = "CTN"
+            unitType.SaveRecord().ThrowIfError()
+        End If
         Dim group As New ProductGroup(sysArgs)
-        group.AddNew()
-        group.ProductGroupCode = "APL"
-        group.DescriptionField = "Apples"
-        group.SaveRecord().ThrowIfError()
+        If Not group.OpenRecordByProductGroupCode("APL").IsSuccessful Then
+            group.AddNew()
+            group.ProductGroupCode = "APL"
+            group.DescriptionField = "Apples"
+            group.SaveRecord().ThrowIfError()
+        End If
         Dim product As New Product(sysArgs)
         product.AddNew()
         product.ProductGroupId = CInt(group.ID)

@@ -355,10 +355,12 @@ Public Module WebApi
     ''' The records that the sending site's data (gardelin-transfer.json, gardelin-dispatches.json) names and that the
     ''' receiving site keeps itself: master.sql's product APL-80, season 2026, exporter MKT1, growing region HB and the
     ''' sending packhouse P1, a facility with its packer
-    ''' (made when missing; a packer's packs need a facility of it).
+    ''' (made when missing; a packer's packs need a facility of it); and CustomPlantingNumbers on, so that a planting the
+    ''' importers make keeps the sending site's code, by which they look it up for the grower's next pallet.
     ''' </summary>
     Public Sub SendingSiteRecords(ByVal sysArgs As ISystemArguments, ByVal dataFolder As String)
         ExampleRecords.Master(sysArgs, dataFolder)
+        Registry.AppReg(sysArgs).CustomPlantingNumbers = True
         If CodeId(sysArgs, "Season", "SeasonCode", "2026") > 0 Then
             sysArgs.Db.ExecuteNonQuery(sysArgs.Db.GetSqlStringCommand("UPDATE Season SET StartDate = '20260101', EndDate = '20261231' WHERE SeasonCode = '2026'"))
         End If

@@ -350,7 +350,8 @@ Partial Public Class HostedServiceTests
         For Each label In sent
             Assert.StartsWith(ChrW(2) & $"1|1|{template.ID}|||", label)
             Dim fields As String() = label.TrimEnd(ChrW(3)).Split("|"c).Skip(5).ToArray()
-            Assert.Equal({"CHOICE", "/1"}, fields.Take(2))
+            ' The count: the size code of the product's size (none: the -1 row, N/A) and the fruit per pack.
+            Assert.Equal({"CHOICE", "N/A/1"}, fields.Take(2))
             Assert.Contains(run.StartDateTime.ToString("dd/MM/yy"), fields)
             Assert.Contains("18", fields)
         Next

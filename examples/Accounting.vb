@@ -291,18 +291,10 @@ Public Module Accounting
     Public Sub MakeCustomerDataMapping(ByVal sysArgs As ISystemArguments, ByVal postingGroup As String)
         Dim existing = New DataMapping(sysArgs).ListAsDataMappingsByDataMappingRecordTypeId(2, Date.Now)
         If existing.Any(Function(x) x.PostingGroup = postingGroup) Then Return
-        Dim entityType As New EntityType(sysArgs)
-        If Not entityType.OpenRecordByEntityTypeDescription("Customer").IsSuccessful Then
-            entityType = New EntityType(sysArgs) With {.EntityTypeDescription = "Customer"}
-            Check(entityType.SaveRecord())
-        End If
-        Dim addressType As New EntityAddressType(sysArgs)
-        If Not addressType.OpenRecordByEntityAddressTypeDescription("Invoice").IsSuccessful Then
-            addressType = New EntityAddressType(sysArgs) With {.EntityAddressTypeDescription = "Invoice"}
-            Check(addressType.SaveRecord())
-        End If
-        Check(New DataMapping(sysArgs) With {.DataMappingRecordTypeId = 2, .PostingGroup = postingGroup, .EntityTypeId = CInt(entityType.ID),
-            .EntityAddressTypeId = CInt(addressType.ID), .InvoiceAddressTypeId = CInt(addressType.ID)}.SaveRecord())
+        Dim entityTypeId = WebApi.CodeId(sysArgs, "EntityType", "EntityTypeDescription", "Customer")
+        Dim addressTypeId = WebApi.CodeId(sysArgs, "EntityAddressType", "EntityAddressTypeDescription", "Invoice")
+        Check(New DataMapping(sysArgs) With {.DataMappingRecordTypeId = 2, .PostingGroup = postingGroup, .EntityTypeId = entityTypeId,
+            .EntityAddressTypeId = addressTypeId, .InvoiceAddressTypeId = addressTypeId}.SaveRecord())
     End Sub
 
     ''' <summary>Posts records to a company's set on the Business Central stand-in, signed in with the client's credentials.</summary>

@@ -118,12 +118,7 @@ Public Module SftpExamples
         If site.EntityId <= 0 Then site.EntityId = CInt(entity.ID)
         If site.EdiName = "" Then site.EdiName = "DZ"
         site.SaveRecord().ThrowIfError()
-        Dim unitType As New OrderUnitType(sysArgs)
-        If Not unitType.OpenRecordByOrderUnitTypeCode("CTN").IsSuccessful Then
-            unitType.AddNew()
-            unitType.OrderUnitTypeCode = "CTN"
-            unitType.SaveRecord().ThrowIfError()
-        End If
+        Dim unitTypeId As Integer = WebApi.CodeId(sysArgs, "OrderUnitType", "OrderUnitTypeCode", "CTN")
         Dim group As New ProductGroup(sysArgs)
         If Not group.OpenRecordByProductGroupCode("APL").IsSuccessful Then
             group.AddNew()
@@ -134,7 +129,7 @@ Public Module SftpExamples
         Dim product As New Product(sysArgs)
         product.AddNew()
         product.ProductGroupId = CInt(group.ID)
-        product.OrderUnitTypeId = CInt(unitType.ID)
+        product.OrderUnitTypeId = unitTypeId
         product.FruitPerPack = 12
         product.Weight = 12D
         product.ProductCode = "APL12"
@@ -169,7 +164,7 @@ Public Module SftpExamples
         line.OrderId = CInt(order.ID)
         line.ProductId = CInt(product.ID)
         line.DespatchId = CInt(despatch.ID)
-        line.OrderUnitTypeId = CInt(unitType.ID)
+        line.OrderUnitTypeId = unitTypeId
         line.Quantity = 40
         line.PricePerUnit = 18.5D
         line.SaveRecord().ThrowIfError()

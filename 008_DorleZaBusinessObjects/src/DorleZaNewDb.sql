@@ -4863,6 +4863,12 @@ GO
 INSERT INTO [dbo].[PackrunStatus] ([PackrunStatusID], [PackrunStatusDescription]) VALUES
   (1, 'Current'), (2, 'Completed'), (3, 'Pending');
 GO
+INSERT INTO [dbo].[PackrunType] ([PackrunTypeID], [PackrunTypeDescription]) VALUES
+  (1, 'Purchase'), (2, 'Contract'), (3, 'Degreening Packrun'), (4, 'Enter Return To Supplier'), (5, 'Internal Sale'),
+  (6, 'Keep Seperate'), (7, 'Mixed Produce'), (8, 'Pack'), (9, 'Packout'), (10, 'Packrun'), (11, 'Prepack Retip'),
+  (12, 'Regrade'), (13, 'Returned To Supplier'), (14, 'Rework Packrun'), (15, 'Single Crop Job Card'), (16, 'Standard'),
+  (17, 'Supplier Produce'), (18, 'Repack');
+GO
 INSERT INTO [dbo].[PackStatus] ([PackStatusID], [PackStatusDescription]) VALUES
   (1, 'Packed'), (2, 'Instore'), (3, 'Despatched'), (4, 'Deleted'), (5, 'Re Tipped'), (6, 'Write Off'),
   (7, 'Tipped'), (8, 'In Transit'), (9, 'Downgraded'), (10, 'Wasted'), (11, 'Allocated'),
@@ -6685,6 +6691,12 @@ INSERT INTO [dbo].[Grade] ([GradeId], [GradeCode], [GradeDescription]) VALUES (-
 INSERT INTO [dbo].[Market] ([MarketId], [MarketCode], [MarketDescription]) VALUES (-1, 'N/A', 'N/A');
 INSERT INTO [dbo].[Marketer] ([MarketerId], [MarketerCode], [MarketerDescription]) VALUES (-1, 'N/A', 'N/A');
 INSERT INTO [dbo].[TransportCompany] ([TransportCompanyId], [TransportCompanyCode], [TransportCompanyDescription]) VALUES (-1, 'N/A', 'N/A');
+-- issue 45: the -1 rows of a despatch with no container type, an order with no currency, a packrun with no packing attribute
+-- and a facility with no packer (vw_DespatchWebApiData gives their codes to DispatchWebApiExport)
+INSERT INTO [dbo].[ContainerType] ([ContainerTypeId], [ContainerTypeCode], [ContainerTypeDescription]) VALUES (-1, 'N/A', 'N/A');
+INSERT INTO [dbo].[Currency] ([CurrencyId], [CurrencyCode], [CurrencyDescription]) VALUES (-1, 'N/A', 'N/A');
+INSERT INTO [dbo].[PackingAttribute] ([PackingAttributeId], [PackingAttributeCode], [PackingAttributeDescription]) VALUES (-1, 'N/A', 'N/A');
+INSERT INTO [dbo].[Packer] ([PackerId], [PackerCode], [PackerDescription]) VALUES (-1, 'N/A', 'N/A');
 GO
 -- issue 24, BusinessCentralExport's purchase orders (010 BcPurchaseOrder): a purchase order's header rows (one per
 -- purchase order line, filtered on UnitPrice) with its receipt's supplier (and the production company of the

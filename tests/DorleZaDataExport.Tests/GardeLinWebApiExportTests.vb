@@ -153,15 +153,29 @@ Public Class GardeLinWebApiExportTests
     <Fact>
     Public Sub DispatchExportPostsASaleOfNoMarketExporterOrCarrier()
         Dim despatchId = DorleZaExamples.WebApi.ExampleDespatch(_sysArgs, _site.ExampleData, "PH1")
+        ' As master.sql's D-2001: no container type, currency, packing attribute or packs' facility, a packrun of type Packout.
         _sysArgs.Db.ExecuteNonQuery(_sysArgs.Db.GetSqlStringCommand(
-            $"UPDATE [Order] SET MarketId = -1, MarketerId = -1 WHERE OrderID = (SELECT OrderID FROM Despatch WHERE DespatchID = {despatchId}); " &
-            $"UPDATE Despatch SET LocalTransportCompanyID = -1 WHERE DespatchID = {despatchId}"))
-
-        Dim result = New DispatchWebApiExport(_sysArgs).ExportDispatchData(despatchId, CInt(_site.Connection.ID))
+            $"UPDATE [Order] SET MarketId = -1, MarketerId = -1, CurrencyId = -1 WHERE OrderID = (SELECT OrderID FROM Despatch WHERE DespatchID = {despatchId}); " &
+            $"UPDATE Despatch SET LocalTransportCompanyID = -1, ContainerTypeId = -1 WHERE DespatchID = {despatchId}; " &
+            $"UPDATE Packrun SET PackingAttributeId = -1, PackrunTypeID = {CInt(DorleZa.Interfaces.Enumerators.PackrunTypeIndex.Packout)} WHERE PackrunId IN " &
+            $"(SELECT j.PackrunID FROM PackJob j INNER JOIN Pack p ON p.PackJobID = j.PackJobID INNER JOIN DespatchPack d ON d.PackId = p.PackID WHERE d.DespatchId = {despatchId}); " &
+            $"UPDATE Pack SET FacilityId = -1 WHERE PackID IN (SELECT PackId FROM DespatchPack WHERE DespatchId = {despatchId})"))
+        Registry.AppReg(_sysArgs).SyncInvoiceDataToGardeLin = True
+        Dim result As IMethodResult
+        Try
+            result = New DispatchWebApiExport(_sysArgs).ExportDispatchData(despatchId, CInt(_site.Connection.ID))
+        Finally
+            Registry.AppReg(_sysArgs).SyncInvoiceDataToGardeLin = False
+        End Try
 
         Assert.True(result.Result = IMethodResult.MethodResultStatus.Success, result.ErrorMessage)
         Dim sent = _site.Posted("dispatch/dispatch").Single().Single()
         Assert.Equal({"N/A", "N/A", "N/A", "PH1"}, {"Market", "Carrier", "Exporter", "Site"}.Select(Function(k) CStr(sent(k)("Code"))).ToArray())
+        Dim container = sent("DispatchContainers").Single()
+        Dim productLine = container("Pallets").Single()("PalletLines").Single()("ProductLine")
+        Assert.Equal({"N/A", "Packout", "N/A", "N/A", "N/A"},
+                     {CStr(container("ContainerTypeCode")), CStr(productLine("ProductionRun")("ProductionRunTypeCode")), CStr(productLine("ProductionRun")("PackingAttribute")),
+                      CStr(productLine("Packhouse")("Code")), CStr(sent("InvoiceLines").Single()("CurrencyCode"))})
     End Sub
 
     <Fact>

@@ -77,6 +77,7 @@ namespace DorleZa.ApplicationLogic.Costs
             try
             {
                 _tran = tran;
+                _calculator = new OperationalCostCalculator(_sysArgs, tran);
                 IMethodResult retv;
                 var tpl = new OperationalCostTemplate(_sysArgs, tran);
                 instance.SetDbTransaction(tran);

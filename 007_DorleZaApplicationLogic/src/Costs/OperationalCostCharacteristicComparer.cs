@@ -72,7 +72,7 @@ namespace DorleZa.ApplicationLogic.Costs
                         result += CompareIdValues(a.NzInt("HandlingUnitId"), (List<object>)characteristic.CharacteristicValueIds);
                         break;
                     case (int)CharacteristicType.CharacteristicTypeIndex.Packrun:
-                        result += CompareIdValues(a.NzInt("PackrunId"), (List<object>)characteristic.CharacteristicValueIds) + CompareIdValues(a.NzInt("TippedPackrunId"), (List<object>)characteristic.CharacteristicValueIds);
+                        result += Math.Max(CompareIdValues(a.NzInt("PackrunId"), (List<object>)characteristic.CharacteristicValueIds), CompareIdValues(a.NzInt("TippedPackrunId"), (List<object>)characteristic.CharacteristicValueIds));
                         break;
                     case (int)CharacteristicType.CharacteristicTypeIndex.Supplier:
                         result += CompareIdValues(a.NzInt("SupplierId"), (List<object>)characteristic.CharacteristicValueIds);

@@ -129,7 +129,7 @@ namespace DorleZa.ApplicationLogic.Costs
 
                 var affectedProductIds = dtSoldInfo.AsEnumerable().Select(dr => dr.NzInt("DespatchProductSummaryId")).Distinct().ToList();
 
-                DeletePaymentAccountStoredCosts(affectedProductIds);
+                DeletePaymentAccountStoredCosts(affectedProductIds).ThrowIfError();
 
 
                 bih.PerformBulkInsert().ThrowIfError();

@@ -152,7 +152,7 @@ namespace DorleZa.ApplicationLogic.Costs
                 switch (chargeMethodId)
                 {
                     case ChargeMethod.ChargeMethodEnum.Kilograms:
-                        foreach (var group in workTable.AsEnumerable().GroupBy(g => g.NzInt("ProductId")))
+                        foreach (var group in shallowWorkTable.AsEnumerable().GroupBy(g => g.NzInt("ProductId")))
                         {
                             productQuantityList.Allocate(group.Key, group.Sum(x => x.NzDec("UnitWeight") * (decimal)x.NzInt("Units")));
                         }

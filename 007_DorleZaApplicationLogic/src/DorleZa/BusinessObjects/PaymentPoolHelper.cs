@@ -217,8 +217,8 @@ namespace DorleZa.BusinessObjects
                             invoice.AddNew();
                             invoice.PaymentPoolId = this._paymentPoolId;
                             invoice.SupplierId = levelGroup.First().NzInt("SupplierId");
-                            invoice.SupplierModuleId = -1;
-                            invoice.PackrunId = -1;
+                            invoice.SupplierModuleId = this._paymentPool.PaymentLevelId == 2 ? levelGroup.Key : (this._paymentPool.PaymentLevelId == 3 ? levelGroup.First().NzInt("SupplierModuleId") : -1);
+                            invoice.PackrunId = this._paymentPool.PaymentLevelId == 3 ? levelGroup.Key : -1;
                             invoice.InvoiceDate = DateTime.Now;
                             switch (Registry.AppReg(this._sysArgs, dbTran).InvoiceNumberFormatId)
                             {
@@ -385,6 +385,10 @@ namespace DorleZa.BusinessObjects
         {
             decimal amount = dataRows.Sum(x => x.NzDec(columnName));
             decimal tces = dataRows.Sum(x => x.NzDec("TCEs"));
+            if (tces == 0)
+            {
+                return;
+            }
             decimal avgValue = amount / tces;
 
             foreach (var dr in dataRows)

@@ -330,7 +330,7 @@ namespace DorleZa.BusinessObjects
 
                 foreach (DataRowView rowView in dv)
                 {
-                    if (!cost.CostType.IsPackingCharge || !rowView.Nz("PackingChargeApplicable", false))
+                    if (!cost.CostType.IsPackingCharge || rowView.Nz("PackingChargeApplicable", false))
                     {
                         switch ((ChargeMethod.ChargeMethodIndex)cost.CostType.ChargeMethodId)
                         {
@@ -340,7 +340,7 @@ namespace DorleZa.BusinessObjects
                                 continue;
 
                             case ChargeMethod.ChargeMethodIndex.PercentageOfFob:
-                                rowView[costColName] = (rowView.NzDec("Quantity") * cost.Rate / 100);
+                                rowView[costColName] = (rowView.NzDec("GrossSales") * cost.Rate / 100);
                                 break;
 
                             case ChargeMethod.ChargeMethodIndex.PerKilo:

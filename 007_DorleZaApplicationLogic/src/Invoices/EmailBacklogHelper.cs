@@ -93,7 +93,7 @@ namespace DorleZa.ApplicationLogic.Invoices
                 foreach (var batch in invoiceIds.InBatches(500))
                 {
                     filterArgs.set_ReportIds("=", batch.ToList());
-                    var emailBo = new EmailBacklog(this._sysArgs);
+                    var emailBo = new EmailBacklog(this._sysArgs, _dbTrans);
                     emailBo.BulkDeleteRecordsByFilterArguments(filterArgs, true)
                         .ThrowIfError();
                 }

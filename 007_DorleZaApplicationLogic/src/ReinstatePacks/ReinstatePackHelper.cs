@@ -57,6 +57,7 @@ namespace DorleZa.ApplicationLogic.ReinstatePacks
                 result.ThrowIfError("Error deleting write off pallet lines: " + result.ErrorMessage);
 
                 result = new Pallet(_sysArgs, _dbTrans).RecalculatePalletLines(palletId, _dbTrans);
+                result.ThrowIfError("Error recalculating pallet lines: " + result.ErrorMessage);
             }
             catch (MethodResultException ex)
             {

@@ -62,6 +62,9 @@ namespace DorleZa.ApplicationLogic.StockReturns
                 int nzPackagingSummaryPalletId = 0;
                 foreach (var pPMap in palletPackIds)
                 {
+                    hasMissingPacks = false;
+                    dockDoorReturn = false;
+                    nzPackagingSummaryPalletId = 0;
                     methodRes = pack.OpenRecord(pPMap.Key);
                     if (methodRes.Result != IMethodResult.MethodResultStatus.Successful)
                         throw new Exception(methodRes.ErrorMessage);

@@ -188,7 +188,7 @@ namespace DorleZa.ApplicationLogic.StoredCosts
 							CTE_PalletLineToPack_1.PalletLineId,
 							OrderLine.OrderId
 
-						UNION
+						UNION ALL
 
 						SELECT
 							PalletLine.PalletLineId,
@@ -204,7 +204,7 @@ namespace DorleZa.ApplicationLogic.StoredCosts
 							PalletLine.PalletLineId,
 							CreditNote.OrderId
 
-						UNION
+						UNION ALL
 
 						SELECT
 							PalletLine.PalletLineId,

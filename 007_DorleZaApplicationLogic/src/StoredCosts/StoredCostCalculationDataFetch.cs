@@ -195,10 +195,10 @@ namespace DorleZa.ApplicationLogic.StoredCosts
                 CAST(COUNT(Pack.PackId) AS DECIMAL(18, 6)) AS Quantity, 
                 CAST(COUNT(Pack.PackId) AS DECIMAL(18, 6)) * Product.TCE AS TCE, 
                 SUM(Pack.Weight) AS Weight,
-                Product.FruitPerPack * PalletLine.Quantity AS Count, Product.VarietyId, Product.GradeId, Product.ProduceId, Product.HandlingUnitId,
+                Product.FruitPerPack * CAST(COUNT(Pack.PackId) AS DECIMAL(18, 6)) AS Count, Product.VarietyId, Product.GradeId, Product.ProduceId, Product.HandlingUnitId,
                 Product.PackTypeId, Product.ProductSizeId, Product.BrandID, Product.ProductGroupID, Product.FruitLabelId, Product.ItemBrandId, Planting.SubVarietyId,
                 DATEADD(dd, 0, DATEDIFF(dd, 0, Pack.PackedOnDate)) AS PackedOnDate, DATEADD(dd, 0, DATEDIFF(dd, 0, Pack.HarvestDate)) AS HarvestDate, Product.GrowingMethodId, SupplierModule.SupplierId,
-                PackJob.PackRunId, 0 AS IsTippedData, (PalletLine.Quantity) / CASE WHEN PalletTotal.TotalQuantity = 0 THEN 1 ELSE PalletTotal.TotalQuantity END AS PortionOfPallet
+                PackJob.PackRunId, 0 AS IsTippedData, (CAST(COUNT(Pack.PackId) AS DECIMAL(18, 6))) / CASE WHEN PalletTotal.TotalQuantity = 0 THEN 1 ELSE PalletTotal.TotalQuantity END AS PortionOfPallet
 		    FROM
 		    (
                 SELECT
@@ -292,10 +292,10 @@ namespace DorleZa.ApplicationLogic.StoredCosts
                 CAST(COUNT(Pack.PackId) AS DECIMAL(18, 6)) AS Quantity, 
                 CAST(COUNT(Pack.PackId) AS DECIMAL(18, 6)) * Product.TCE AS TCE, 
                 SUM(Pack.Weight) AS Weight,
-                Product.FruitPerPack * PalletLine.Quantity AS Count, Product.VarietyId, Product.GradeId, Product.ProduceId, Product.HandlingUnitId,
+                Product.FruitPerPack * CAST(COUNT(Pack.PackId) AS DECIMAL(18, 6)) AS Count, Product.VarietyId, Product.GradeId, Product.ProduceId, Product.HandlingUnitId,
                 Product.PackTypeId, Product.ProductSizeId, Product.BrandID, Product.ProductGroupID, Product.FruitLabelId, Product.ItemBrandId, Planting.SubVarietyId,
                 DATEADD(dd, 0, DATEDIFF(dd, 0, Pack.PackedOnDate)) AS PackedOnDate, DATEADD(dd, 0, DATEDIFF(dd, 0, Pack.HarvestDate)) AS HarvestDate, Product.GrowingMethodId, SupplierModule.SupplierId,
-                PackJob.PackRunId, 0 AS IsTippedData, (PalletLine.Quantity) / CASE WHEN PalletTotal.TotalQuantity = 0 THEN 1 ELSE PalletTotal.TotalQuantity END AS PortionOfPallet
+                PackJob.PackRunId, 0 AS IsTippedData, (CAST(COUNT(Pack.PackId) AS DECIMAL(18, 6))) / CASE WHEN PalletTotal.TotalQuantity = 0 THEN 1 ELSE PalletTotal.TotalQuantity END AS PortionOfPallet
 		    FROM
 		    (
                 SELECT

@@ -63,7 +63,7 @@ namespace DorleZa.ApplicationLogic.StoredCosts
                 IMethodResult mr = BeforeRecalculate();
                 if (!mr.IsSuccessful)
                 {
-                    mr.Throw();
+                    return mr;
                 }
 
                 DataTable paletLineTable = _dataProvider.FetchStoredCostCalculationData(filterArgs);
@@ -95,6 +95,7 @@ namespace DorleZa.ApplicationLogic.StoredCosts
 
         public IMethodResult RecalculatePalletLineStoredCosts(StoredCostCalculationFilterArguments fargs = null)
         {
+            bool ownsCalculation = false;
             try
             {
                 _fobCalculator = new FobCalculator(_sysArgs, _tran);
@@ -117,6 +118,7 @@ namespace DorleZa.ApplicationLogic.StoredCosts
                     {
                         return mr;
                     }
+                    ownsCalculation = true;
                 }
 
                 DataTable paletLineTable = _dataProvider.FetchStoredCostCalculationData(fargs);
@@ -143,7 +145,7 @@ namespace DorleZa.ApplicationLogic.StoredCosts
             }
             finally
             {
-                if (!UseProcessQueue)
+                if (ownsCalculation)
                 {
                     AfterRecalculate();
                 }

@@ -131,8 +131,11 @@ namespace DorleZa.DapperObjects.BusinessObjects
 
         public List<BrandModel> FetchBrands(IDapperFilterArguments fargs = null)
         {
-            if (fargs == null) fargs = CreateFilterArguments();
-            fargs.Clear();
+            if (fargs == null)
+            {
+                fargs = CreateFilterArguments();
+                fargs.Clear();
+            }
             return FetchListWithProperties(fargs).Cast<BrandModel>().ToList();
         }
         protected override void ValidateRecordUsingDatabase(List<IValidateRecordResult> errors)

@@ -140,7 +140,7 @@ namespace DorleZa.RegistryWrappers
 
         public int DefaultPresizedPalletTypeId
         {
-            get => Conversions.ToInteger(GetValue(SECTION_General, Key_DefaultPresizedPalletTypeId, DefaultSeasonId.ToString()));
+            get => Conversions.ToInteger(GetValue(SECTION_General, Key_DefaultPresizedPalletTypeId, (-1).ToString()));
             set => SetValue(SECTION_General, Key_DefaultPresizedPalletTypeId, value.ToString());
         }
 

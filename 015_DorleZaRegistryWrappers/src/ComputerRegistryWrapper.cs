@@ -230,13 +230,15 @@ namespace DorleZa.RegistryWrappers
             }
         }
         private static string szReportPrinterName_Cache;
+        private static string szReportPrinterName_CacheComputerName;
         public string TempPalletCardPrinterName
         {
             get
             {
-                if (string.IsNullOrEmpty(szReportPrinterName_Cache) | szReportPrinterName_Cache == null)
+                if (string.IsNullOrEmpty(szReportPrinterName_Cache) | szReportPrinterName_Cache == null | szReportPrinterName_CacheComputerName != this.CurrentComputerName)
                 {
                     szReportPrinterName_Cache = this.GetValue(SECTION_PrinterSetup, KEY_PrinterSetup_TempPalletCardName, "");
+                    szReportPrinterName_CacheComputerName = this.CurrentComputerName;
                 }
                 return szReportPrinterName_Cache;
             }
@@ -244,19 +246,22 @@ namespace DorleZa.RegistryWrappers
             {
                 this.SetValue(SECTION_PrinterSetup, KEY_PrinterSetup_TempPalletCardName, value);
                 szReportPrinterName_Cache = value;
+                szReportPrinterName_CacheComputerName = this.CurrentComputerName;
             }
         }
 
         private const string KEY_PrinterSetup_TempPalletCardName = "TempPalletCard";
         private static string szLabelPrinterName_Cache;
+        private static string szLabelPrinterName_CacheComputerName;
 
         public string LabelPrinterName
         {
             get
             {
-                if (string.IsNullOrEmpty(szLabelPrinterName_Cache) | szLabelPrinterName_Cache == null)
+                if (string.IsNullOrEmpty(szLabelPrinterName_Cache) | szLabelPrinterName_Cache == null | szLabelPrinterName_CacheComputerName != this.CurrentComputerName)
                 {
                     szLabelPrinterName_Cache = this.GetValue(SECTION_PrinterSetup, KEY_PrinterSetup_LabelPrinterName, "");
+                    szLabelPrinterName_CacheComputerName = this.CurrentComputerName;
                 }
                 return szLabelPrinterName_Cache;
             }
@@ -264,6 +269,7 @@ namespace DorleZa.RegistryWrappers
             {
                 this.SetValue(SECTION_PrinterSetup, KEY_PrinterSetup_LabelPrinterName, value);
                 szLabelPrinterName_Cache = value;
+                szLabelPrinterName_CacheComputerName = this.CurrentComputerName;
             }
         }
 

@@ -611,7 +611,7 @@ namespace DorleZa.RegistryWrappers
             }
             set
             {
-                SetText(SECTION_General, KEY_ProcessQueueServiceSendTime, Conversions.ToString(value));
+                SetText(SECTION_General, KEY_ProcessQueueServiceSendTime, value.ToString("d/M/yyyy h:mm:ss tt", System.Globalization.DateTimeFormatInfo.InvariantInfo));
             }
         }
         public bool ShowPalletCardReprintConfirmation
@@ -648,7 +648,7 @@ namespace DorleZa.RegistryWrappers
             }
             set
             {
-                SetText(SECTION_General, KEY_InstoreProductSummaryCalculatorLastRun, value.ToString());
+                SetText(SECTION_General, KEY_InstoreProductSummaryCalculatorLastRun, value.ToString("d/M/yyyy h:mm:ss tt", System.Globalization.DateTimeFormatInfo.InvariantInfo));
             }
         }
 
@@ -785,7 +785,7 @@ namespace DorleZa.RegistryWrappers
             }
             set
             {
-                SetText(SECTION_General, KEY_StoredCostServiceCalculationTime, Conversions.ToString(value));
+                SetText(SECTION_General, KEY_StoredCostServiceCalculationTime, value.ToString("d/M/yyyy h:mm:ss tt", System.Globalization.DateTimeFormatInfo.InvariantInfo));
             }
         }
         public bool CalculateOperationalCostsViaService

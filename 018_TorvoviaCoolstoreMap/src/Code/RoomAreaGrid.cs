@@ -264,10 +264,12 @@ namespace Torvovia.CoolstoreMap.Code {
         public List<RowPosition> CreateGridRows() {
             var rowPositions = new List<RowPosition>();
             foreach (var roomArea in this.RoomAreas) {
-                var rows = roomArea.Rows.Where(i => i.PalletHeight > 0 || i.BinHeight > 0);
                 var rowNumber = 0;
-                foreach (var row in rows) {
-                    rowPositions.Add(this.AddRowsToGrid(roomArea, row, rowNumber++));
+                foreach (var row in roomArea.Rows) {
+                    if (row.PalletHeight > 0 || row.BinHeight > 0) {
+                        rowPositions.Add(this.AddRowsToGrid(roomArea, row, rowNumber));
+                    }
+                    rowNumber++;
                 }
             }
             return rowPositions;

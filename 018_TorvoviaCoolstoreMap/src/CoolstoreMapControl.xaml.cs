@@ -709,11 +709,13 @@ namespace Torvovia.CoolstoreMap
 
 		public bool LoadAllProbes(IEnumerable<IGridLocation> probeLocations)
 		{
-			return probeLocations.All(probeLocation => AddProbe(probeLocation));
+			return probeLocations.Select(probeLocation => AddProbe(probeLocation)).ToList().All(added => added);
 		}
 		
 		public void RemoveAllProbes()
 		{
+			foreach (var probeLocation in Probes?.ToList() ?? new List<IGridLocation>())
+				RemoveProbe(probeLocation);
 			Probes?.Clear();
 		}
 		#endregion
@@ -983,7 +985,7 @@ namespace Torvovia.CoolstoreMap
 				heightRec.BorderThickness = new Thickness(3);
 				var gridItem = FocusedRectangle.Tag as GridItem;
 
-				var palletLocation = PalletHeights.SingleOrDefault(palletHeight =>
+				var palletLocation = PalletHeights?.SingleOrDefault(palletHeight =>
 								palletHeight.RoomAreaCode == gridItem.RoomAreaCode &&
 								palletHeight.RowCode == gridItem.RowCode &&
 								palletHeight.ColumnPosition == gridItem.ColumnPosition &&
@@ -1047,7 +1049,7 @@ namespace Torvovia.CoolstoreMap
 				DrawHeights(selectedRectangle, selectedHeight);
 
 				var gridItem = selectedRectangle.Tag as GridItem;
-				var palletLocation = PalletHeights.SingleOrDefault(palletHeight =>
+				var palletLocation = PalletHeights?.SingleOrDefault(palletHeight =>
 								palletHeight.RoomAreaCode == gridItem.RoomAreaCode &&
 								palletHeight.RowCode == gridItem.RowCode &&
 								palletHeight.ColumnPosition == gridItem.ColumnPosition &&

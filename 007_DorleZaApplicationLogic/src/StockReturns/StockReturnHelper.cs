@@ -260,7 +260,7 @@ namespace DorleZa.ApplicationLogic.StockReturns
                 new ReinstatePackHelper(_sysArgs, tran)
                 {
                     NewFacilityId = receiptFacilityId
-                }.ReinstatePallet(packagingSummaryPalletId, packsToUnreturn.ToList());
+                }.ReinstatePallet(packagingSummaryPalletId, packsToUnreturn.ToList()).ThrowIfError();
                 
                 return true;
             }

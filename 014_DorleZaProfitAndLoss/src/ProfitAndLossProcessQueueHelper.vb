@@ -28,6 +28,8 @@ Public Class ProfitAndLossProcessQueueHelper
     ''' </summary>
     Public Property CalculateSeasonId As Int32 = -1
     Private Property _sysArgs As ISystemArguments
+    ' Set once this run has set the in-progress flag, so that only its owner clears it.
+    Private _ownsCalculation As Boolean
 
     Public Sub New(ByVal sysArgs As ISystemArguments)
         Me._sysArgs = sysArgs
@@ -136,8 +138,11 @@ Public Class ProfitAndLossProcessQueueHelper
             Return New MethodResult(ex)
         Finally
             ' Runs on every exit from the Try, including errors and cancellation, so the
-            ' in-progress flag is cleared.
-            AfterRecalculate()
+            ' in-progress flag this run set is cleared; a run refused as busy leaves it to its owner.
+            If Me._ownsCalculation Then
+                Me._ownsCalculation = False
+                AfterRecalculate()
+            End If
         End Try
 
         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
@@ -174,6 +179,7 @@ Public Class ProfitAndLossProcessQueueHelper
         End If
 
         Registry.AppReg(Me._sysArgs).StoredCostCalculationInProgress = True
+        Me._ownsCalculation = True
 
         'Force refresh the stored costs queue - release all currently
         'in progress and set to waiting

@@ -1701,7 +1701,7 @@ namespace DorleZa.ApplicationLogic.Costs
                 case 24: // Per Count
                     return purchaseOrderTable.AsEnumerable().Sum(x => x.NzDec("PerCount"));
                 case 16: // KGs in Complete 
-                    return palletTable.AsEnumerable().Sum(x => x.NzDec("UnitWeight") * x.NzInt("Units"));
+                    return purchaseOrderTable.AsEnumerable().Sum(x => x.NzDec("UnitWeight") * x.NzInt("Units"));
                 case 10: // Number of complete pallets 
                     return purchaseOrderTable.AsEnumerable().GroupBy(dr => dr.NzStr("PalletNumber")).Count();
                 case 17: // Units in complete

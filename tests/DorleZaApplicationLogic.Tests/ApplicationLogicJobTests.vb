@@ -150,6 +150,21 @@ Public Class ApplicationLogicJobTests
     End Sub
 
     <Fact>
+    Public Sub AStoredCostRunRefusedAsBusyLeavesTheRunningCalculationsFlagSet()
+        Registry.AppReg(_sysArgs).StoredCostCalculationInProgress = True
+        Try
+            Dim calculator As New DorleZa.ApplicationLogic.StoredCosts.StoredCostCalculator(_sysArgs)
+            Assert.False(calculator.RecalculatePalletLineStoredCosts(New DorleZa.ApplicationLogic.StoredCosts.StoredCostCalculationFilterArguments()).IsSuccessful)
+            Assert.True(Registry.AppReg(_sysArgs).StoredCostCalculationInProgress)
+            Assert.False(calculator.RecalculatePalletLineStoredCosts(New DorleZa.ApplicationLogic.StoredCosts.StoredCostCalculationFilterArguments(),
+                                                                     New DorleZa.ApplicationLogic.StoredCosts.CostLineFilterArguments()).IsSuccessful)
+            Assert.True(Registry.AppReg(_sysArgs).StoredCostCalculationInProgress)
+        Finally
+            Registry.AppReg(_sysArgs).StoredCostCalculationInProgress = False
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AProcessedPoolPaysItsGrowerPerProductLessThePoolCost()
         Dim costFields As New List(Of PaymentPoolHelper.CustomCost)
         Dim data As DataTable = Nothing

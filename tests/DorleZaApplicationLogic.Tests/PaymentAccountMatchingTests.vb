@@ -81,4 +81,17 @@ Public Class PaymentAccountMatchingTests
         Assert.Equal(0, comparer.NumberOfMatchingPropertyValues(rows.Rows.Add(#2/29/2024#), march))
     End Sub
 
+    <Fact>
+    Public Sub APackrunCharacteristicMatchesOnceWhetherTheRowWasPackedOrTippedOnAListedRun()
+        Dim rows As New DataTable() ' as the packrun cost calculation fetches them
+        For Each c In {"PackrunId", "TippedPackrunId", "SeasonId"} : rows.Columns.Add(c, GetType(Integer)) : Next
+        Dim comparer As New OperationalCostCharacteristicComparer()
+        Dim runs7And8 = Mapping(1, Characteristic.Value(CT.Packrun, 3, {7, 8}))
+        Dim runs7And8In2024 = Mapping(2, Characteristic.Value(CT.Packrun, 3, {7, 8}), Characteristic.Value(CT.Season, 1, {2024}))
+
+        Assert.Equal(4, comparer.NumberOfMatchingPropertyValues(rows.Rows.Add(7, 8, 2024), runs7And8))
+        Assert.Equal(5, comparer.NumberOfMatchingPropertyValues(rows.Rows.Add(7, 8, 2024), runs7And8In2024))
+        Assert.Equal(0, comparer.NumberOfMatchingPropertyValues(rows.Rows.Add(7, 8, 2023), runs7And8In2024)) ' season fails
+    End Sub
+
 End Class

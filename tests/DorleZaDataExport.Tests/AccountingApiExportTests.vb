@@ -216,11 +216,11 @@ Public Class AccountingApiExportTests
             rows.Columns.Add("amount", GetType(Decimal))
             rows.Rows.Add("13100", "13150", "Apples", "ROYGAL", "HB", 1250.5D)
 
-            ' In an en-NZ user's culture (TranslationUtil sets the thread's): the job writes its export time as the culture's
-            ' date text, which the registry reads back as d/M/yyyy h:mm:ss tt.
+            ' In an en-GB user's culture (TranslationUtil sets the thread's), whose times are 24-hour: the job writes its
+            ' export time as d/M/yyyy h:mm:ss tt whatever the culture, which the registry reads back.
             Dim result As IMethodResult
             Dim culture = Threading.Thread.CurrentThread.CurrentCulture
-            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-NZ")
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
             Try
                 result = New DorleZa.DataExport.BusinessCentralExport(_sysArgs).ExportProductInventory(rows)
             Finally

@@ -54,6 +54,17 @@ Public Class QueuedDespatchAndPaymentTests
     End Sub
 
     <Fact>
+    Public Sub ARunRefusedAsBusyLeavesTheRunningCalculationsFlagSet()
+        Registry.AppReg(Db.SysArgs).StoredCostCalculationInProgress = True
+        Try
+            Assert.False(New ProfitAndLossProcessQueueHelper(Db.SysArgs).CalculateProfitAndLossUsingProcessQueue().IsSuccessful)
+            Assert.True(Registry.AppReg(Db.SysArgs).StoredCostCalculationInProgress)
+        Finally
+            Registry.AppReg(Db.SysArgs).StoredCostCalculationInProgress = False
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub APaymentWritesAnInvoiceLineAPricingRowAndTheNextPaymentReversesIt()
         Dim groupId = Db.Insert("PaymentGroup", "PaymentGroupCode", "G1")
         Dim accountId = Db.Insert("PaymentAccount", "PaymentAccountCode", "A1", "PaymentGroupId", groupId, "IncludeInwardsReceipts", 1)

@@ -179,6 +179,43 @@ Public Class ApplicationLogicJobTests
     End Sub
 
     <Fact>
+    Public Sub APoolPooledByTceWithoutTcesIsStillPaid()
+        Dim costFields As New List(Of PaymentPoolHelper.CustomCost)
+        Dim data As DataTable = Nothing
+        Dim poolId As Integer = ApplicationLogicExamples.MakePaymentPool(_sysArgs, data, costFields)
+        Registry.AppReg(_sysArgs).PoolSalesByTCE = True
+        Try
+            Dim result As IMethodResult = New PaymentPoolHelper(_sysArgs, poolId).ProcessPayment(data, costFields)
+            Assert.True(result.IsSuccessful, result.ErrorMessage)
+        Finally
+            Registry.AppReg(_sysArgs).PoolSalesByTCE = False
+        End Try
+        Assert.Equal(1680D, CDec(_db.Scalar("SELECT SUM(l.Total) FROM PaymentInvoiceLine l INNER JOIN PaymentInvoice i ON i.PaymentInvoiceId = l.PaymentInvoiceId WHERE i.PaymentPoolId = @id", poolId)))
+    End Sub
+
+    <Fact>
+    Public Sub ANumberedInvoiceOfAModuleLevelPoolIsTheModulesAndTheNextRunReusesIt()
+        Dim costFields As New List(Of PaymentPoolHelper.CustomCost)
+        Dim data As DataTable = Nothing
+        Dim poolId As Integer = ApplicationLogicExamples.MakePaymentPool(_sysArgs, data, costFields)
+        _db.Scalar("UPDATE PaymentPool SET PaymentLevelId = 2 WHERE PaymentPoolId = @id", poolId)
+        Dim moduleId As Integer = CInt(_db.Scalar($"INSERT INTO SupplierModule (SupplierId, SupplierModuleCode) VALUES (@id, 'M{poolId}'); SELECT CAST(SCOPE_IDENTITY() AS INT)", CInt(data.Rows(0)("SupplierId"))))
+        data.Columns.Add("SupplierModuleId", GetType(Integer))
+        For Each row As DataRow In data.Rows : row("SupplierModuleId") = moduleId : Next
+        Registry.AppReg(_sysArgs).InvoiceNumberFormatId = 2
+        Try
+            For run As Integer = 1 To 2
+                Dim result As IMethodResult = New PaymentPoolHelper(_sysArgs, poolId).ProcessPayment(data, costFields)
+                Assert.True(result.IsSuccessful, result.ErrorMessage)
+            Next
+        Finally
+            Registry.AppReg(_sysArgs).InvoiceNumberFormatId = 1
+        End Try
+        Assert.Equal(1, CInt(_db.Scalar("SELECT COUNT(*) FROM PaymentInvoice WHERE PaymentPoolId = @id", poolId)))
+        Assert.Equal(moduleId, CInt(_db.Scalar("SELECT SupplierModuleId FROM PaymentInvoice WHERE PaymentPoolId = @id", poolId)))
+    End Sub
+
+    <Fact>
     Public Sub APoolThatDoesNotExistIsNotProcessed()
         Dim result As IMethodResult = New PaymentPoolHelper(_sysArgs, 99999).ProcessPayment(New DataTable(), New List(Of PaymentPoolHelper.CustomCost))
         Assert.False(result.IsSuccessful)

@@ -150,6 +150,21 @@ Public Class ApplicationLogicJobTests
     End Sub
 
     <Fact>
+    Public Sub AStoredCostRunRefusedAsBusyLeavesTheRunningCalculationsFlagSet()
+        Registry.AppReg(_sysArgs).StoredCostCalculationInProgress = True
+        Try
+            Dim calculator As New DorleZa.ApplicationLogic.StoredCosts.StoredCostCalculator(_sysArgs)
+            Assert.False(calculator.RecalculatePalletLineStoredCosts(New DorleZa.ApplicationLogic.StoredCosts.StoredCostCalculationFilterArguments()).IsSuccessful)
+            Assert.True(Registry.AppReg(_sysArgs).StoredCostCalculationInProgress)
+            Assert.False(calculator.RecalculatePalletLineStoredCosts(New DorleZa.ApplicationLogic.StoredCosts.StoredCostCalculationFilterArguments(),
+                                                                     New DorleZa.ApplicationLogic.StoredCosts.CostLineFilterArguments()).IsSuccessful)
+            Assert.True(Registry.AppReg(_sysArgs).StoredCostCalculationInProgress)
+        Finally
+            Registry.AppReg(_sysArgs).StoredCostCalculationInProgress = False
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AProcessedPoolPaysItsGrowerPerProductLessThePoolCost()
         Dim costFields As New List(Of PaymentPoolHelper.CustomCost)
         Dim data As DataTable = Nothing
@@ -161,6 +176,43 @@ Public Class ApplicationLogicJobTests
         Assert.Equal(1680D, CDec(_db.Scalar("SELECT SUM(Total) FROM PaymentInvoiceLine WHERE PaymentInvoiceId = @id", invoiceId)))
         Assert.Equal(35D, CDec(_db.Scalar("SELECT SUM(Total) FROM PaymentInvoiceCostLine WHERE PaymentInvoiceId = @id AND CostTypeId = -3 AND PaymentPoolCostId > 0", invoiceId)))
         Assert.True(CBool(_db.Scalar("SELECT Processed FROM PaymentPool WHERE PaymentPoolId = @id", poolId)))
+    End Sub
+
+    <Fact>
+    Public Sub APoolPooledByTceWithoutTcesIsStillPaid()
+        Dim costFields As New List(Of PaymentPoolHelper.CustomCost)
+        Dim data As DataTable = Nothing
+        Dim poolId As Integer = ApplicationLogicExamples.MakePaymentPool(_sysArgs, data, costFields)
+        Registry.AppReg(_sysArgs).PoolSalesByTCE = True
+        Try
+            Dim result As IMethodResult = New PaymentPoolHelper(_sysArgs, poolId).ProcessPayment(data, costFields)
+            Assert.True(result.IsSuccessful, result.ErrorMessage)
+        Finally
+            Registry.AppReg(_sysArgs).PoolSalesByTCE = False
+        End Try
+        Assert.Equal(1680D, CDec(_db.Scalar("SELECT SUM(l.Total) FROM PaymentInvoiceLine l INNER JOIN PaymentInvoice i ON i.PaymentInvoiceId = l.PaymentInvoiceId WHERE i.PaymentPoolId = @id", poolId)))
+    End Sub
+
+    <Fact>
+    Public Sub ANumberedInvoiceOfAModuleLevelPoolIsTheModulesAndTheNextRunReusesIt()
+        Dim costFields As New List(Of PaymentPoolHelper.CustomCost)
+        Dim data As DataTable = Nothing
+        Dim poolId As Integer = ApplicationLogicExamples.MakePaymentPool(_sysArgs, data, costFields)
+        _db.Scalar("UPDATE PaymentPool SET PaymentLevelId = 2 WHERE PaymentPoolId = @id", poolId)
+        Dim moduleId As Integer = CInt(_db.Scalar($"INSERT INTO SupplierModule (SupplierId, SupplierModuleCode) VALUES (@id, 'M{poolId}'); SELECT CAST(SCOPE_IDENTITY() AS INT)", CInt(data.Rows(0)("SupplierId"))))
+        data.Columns.Add("SupplierModuleId", GetType(Integer))
+        For Each row As DataRow In data.Rows : row("SupplierModuleId") = moduleId : Next
+        Registry.AppReg(_sysArgs).InvoiceNumberFormatId = 2
+        Try
+            For run As Integer = 1 To 2
+                Dim result As IMethodResult = New PaymentPoolHelper(_sysArgs, poolId).ProcessPayment(data, costFields)
+                Assert.True(result.IsSuccessful, result.ErrorMessage)
+            Next
+        Finally
+            Registry.AppReg(_sysArgs).InvoiceNumberFormatId = 1
+        End Try
+        Assert.Equal(1, CInt(_db.Scalar("SELECT COUNT(*) FROM PaymentInvoice WHERE PaymentPoolId = @id", poolId)))
+        Assert.Equal(moduleId, CInt(_db.Scalar("SELECT SupplierModuleId FROM PaymentInvoice WHERE PaymentPoolId = @id", poolId)))
     End Sub
 
     <Fact>

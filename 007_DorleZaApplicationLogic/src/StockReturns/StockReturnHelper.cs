@@ -62,6 +62,9 @@ namespace DorleZa.ApplicationLogic.StockReturns
                 int nzPackagingSummaryPalletId = 0;
                 foreach (var pPMap in palletPackIds)
                 {
+                    hasMissingPacks = false;
+                    dockDoorReturn = false;
+                    nzPackagingSummaryPalletId = 0;
                     methodRes = pack.OpenRecord(pPMap.Key);
                     if (methodRes.Result != IMethodResult.MethodResultStatus.Successful)
                         throw new Exception(methodRes.ErrorMessage);
@@ -257,7 +260,7 @@ namespace DorleZa.ApplicationLogic.StockReturns
                 new ReinstatePackHelper(_sysArgs, tran)
                 {
                     NewFacilityId = receiptFacilityId
-                }.ReinstatePallet(packagingSummaryPalletId, packsToUnreturn.ToList());
+                }.ReinstatePallet(packagingSummaryPalletId, packsToUnreturn.ToList()).ThrowIfError();
                 
                 return true;
             }

@@ -1796,7 +1796,6 @@ Public Class ContractPackingInvoice
       Registry.AppReg(mSysArgs).NextContractPackingInvoiceNumber += 1
 
 
-      'step 2)
       '		Create the invoice lines.
       'iterate through the actual bills and add them as lines for the deduction
       'if the charge method on the rule is flat charge then there will only ever be 1 line with a quantity of one a charge of the actual bill amount

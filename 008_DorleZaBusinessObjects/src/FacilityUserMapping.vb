@@ -624,10 +624,9 @@ SaveRecordDbCommandCreateAddParameters(myDb, myDbCommand, bIsInsert)
                             Data.ExecuteNonQuery(mSysArgs, mDbTransaction, cmd)
                         End Using
                     End With
-                    ' Bug 4358
                     Me.RecordIsDeleted = True
                     Me.DeleteRecordAudit()
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value) ' Bug 1904 I changed this from Me.ID. as I want the one done when Open errors out to be broadcast - wiill test whether I get an infinite loop.
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value) ' I changed this from Me.ID. as I want the one done when Open errors out to be broadcast - wiill test whether I get an infinite loop.
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
                     ' A SqlException with this ErrorCode is reported through the application's
@@ -859,7 +858,7 @@ SaveRecordDbCommandCreateAddParameters(myDb, myDbCommand, bIsInsert)
     End Function
 
     Public Overrides Function FetchList(filterArgs As IFilterArguments) As Object
-        Dim groupBySQL As String = String.Empty ' Bug 4625
+        Dim groupBySQL As String = String.Empty
         Return Me.FetchList(filterArgs, groupBySQL)
     End Function
 

@@ -23,7 +23,6 @@ Public Class IdentifyingTag
 
 #Region " Declarations "
 
-	' **Issue12184
 	' Added this new Property which will be used on the Edit Form to set Enabled = False
 	' for all controls if its value is True
 	Public Overrides ReadOnly Property GenericUIEnabled As Boolean
@@ -737,7 +736,6 @@ Public Class IdentifyingTag
 			.Id("<>") = Me.ID
 
 			If RecordCount(existingItemArgs) > 0 Then
-				'**Issue12206
 				' Removed reference the checking Deleted Date
 				errors.Add(New ValidateRecordResult("IdentifyingTagCode", "A record with this Code already exists.  " &
 																		  "Note: Check for any deleted record(s) which may conflict and reactivate if necessary."))
@@ -857,7 +855,6 @@ Public Class IdentifyingTag
 			' another table. It is turned into the shared foreign key message instead of the
 			' raw text.
 			If Not (sqlEx Is Nothing) AndAlso (sqlEx.Number = cForeignKeyError) Then
-				'**Issue12192
 				' Simplified and centralized the text of message
 				Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 			Else
@@ -1565,7 +1562,6 @@ Public Class IdentifyingTag
 
 	End Function
 
-	' **Issue12206
 	' Modified this routine quite a bit to cover dealing with relating Tags to either
 	' Packaging Material or Product.
 	Public Shared Function AddTagsToDataTable(sysArgs As Torvovia.Interfaces.ISystemArguments,

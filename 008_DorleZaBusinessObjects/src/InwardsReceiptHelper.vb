@@ -82,7 +82,7 @@ Public Class InwardsReceiptHelper
 
 				numCreatedPacks += unitsPerPallet
 
-				'this logic is specific to #853 and we may need to split this logic for other requirements
+				'this logic is specific to this requirement and we may need to split this logic for other requirements
 				Dim ids = header.TransPack.Where(Function(tp) p.Contains(tp.LookupField)).Select(Function(tp) tp.PackId).ToList()
 				' Add throws on a repeated pallet number, or on a key the caller's map already
 				' holds. The whole receipt then fails.

@@ -996,7 +996,7 @@ Public Class PackrunSummary
                     ' the stored value. That test uses the server's date rather than the local
                     ' clock.
                     result = OpenRecord(value)
-                    ' TFS 2018259 - Skip deleting the Packrun Summary when its deleted date has already passed, unless the delete is enforced.
+                    ' Skip deleting the Packrun Summary when its deleted date has already passed, unless the delete is enforced.
                     If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(MethodResultStatus.ok)
 
                     ' The steps run in order: delete rules, then children, then the row

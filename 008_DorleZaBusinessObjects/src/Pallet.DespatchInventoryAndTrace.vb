@@ -71,7 +71,7 @@ Partial Public Class Pallet
 						supCode = sup.SupplierCode
 					End If
 				End With
-				'#1201 - changed copy to give clearer information to the user
+				'changed copy to give clearer information to the user
 				unavailableStock.Add(
 				 String.Format("There is currently no {0} in store for supplier {1} and pack date {2}.",
 				  prodDesc, supCode, pd))
@@ -190,7 +190,7 @@ Partial Public Class Pallet
 
 				'warn if product selected was not enough to fulfill the order
 				If unitsReqd > 0 Then
-					'#1201 - changed copy to give clearer information to the user
+					'changed copy to give clearer information to the user
 					Dim prodDesc = (From row In productGroup.Group Select row.NzStr("ProductDescription")).Take(1).Single
 					' totalUnits is everything found for this group, counting whole pallets too.
 					unavailableStock.Add(

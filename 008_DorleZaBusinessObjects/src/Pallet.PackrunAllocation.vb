@@ -228,7 +228,7 @@ Partial Public Class Pallet
             ' pack is validated again. For example, 40 packs against a per-weight line take one
             ' lookup and all 40 get that line.
             Dim nCurrentOrderLineId = 0
-            Dim ignoreHandlingFrequency as boolean = false '#106487
+            Dim ignoreHandlingFrequency as boolean = false
             For Each currentPack As Pack In palletRecord.Packs
                 Dim tk As TransPack = th.CreateTransPack
                 tk.PalletId = nPalletId
@@ -260,7 +260,7 @@ Partial Public Class Pallet
                             If ignoreHandlingFrequency= false then
                                 Dim newOrderLine As IAllocationOrderLine = orderValidator.GetValidatedOrderLine(currentPack.ProductId, palletRecord.FacilityId, 1, currentPack.Weight)
                                 nCurrentOrderLineId = CInt(newOrderLine.ID)
-                                ignoreHandlingFrequency = (newOrderLine.OrderUnitTypeId <> OrderUnitTypeIndex.UnitsPerPallet) '#106487
+                                ignoreHandlingFrequency = (newOrderLine.OrderUnitTypeId <> OrderUnitTypeIndex.UnitsPerPallet)
                             End If
                             tk.DespatchOrderLineId = nCurrentOrderLineId
                         Else

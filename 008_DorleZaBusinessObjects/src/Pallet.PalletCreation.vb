@@ -325,7 +325,7 @@ Partial Public Class Pallet
                 td.StorageTypeId = storageTypeId
                 td.PickTypeId = PickTypeId
 
-                'JIRA-619 set the lookup field on the fully created pallet in case it was changed as it is already taken.
+                'set the lookup field on the fully created pallet in case it was changed as it is already taken.
                 nPalletNumbers(w) = td.LookupField
             Next
 

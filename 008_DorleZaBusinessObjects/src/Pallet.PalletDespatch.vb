@@ -251,7 +251,7 @@ Partial Public Class Pallet
                 End If
             End If
 
-            '19/2/20: #533 Added boolean processPalletDispatch to remove lots of unnecessary code for return of wrong pallet. Split out into note and return of warehouse goods.
+            '19/2/20: Added boolean processPalletDispatch to remove lots of unnecessary code for return of wrong pallet. Split out into note and return of warehouse goods.
             If processPalletDispatch Then
 
                 If loggingDispatch Then LogAutoTransferMessage(thisPallet.LookupField + " Pallets created in packed status", True, MethodBase.GetCurrentMethod().Name)

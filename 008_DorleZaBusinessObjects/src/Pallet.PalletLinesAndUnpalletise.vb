@@ -224,7 +224,7 @@ Partial Public Class Pallet
                 adjustAmount = -1
             End If
 
-            'Task: #20101201134348258 - waiting costs
+            'waiting costs
             transTypeId = DorleZaConstants.TransTypeIndex.TransferToNewPallet
 
             ' Adjusts one unit of the pallet type's packaging material at the pallet's facility as
@@ -272,7 +272,7 @@ Partial Public Class Pallet
         Dim oldSystemTransactionCache As Boolean = mSysArgs.ObjectEvents.IsCacheStarted
 
         Try
-            '#20170508131631536 do not refresh cache if it was already started
+            'do not refresh cache if it was already started
             If Not oldSystemTransactionCache Then
                 mSysArgs.ObjectEvents.CacheStart()
             End If
@@ -379,7 +379,7 @@ Partial Public Class Pallet
             transPack.DisplayUntilDate = packToUnpalletise.DisplayUntilDate
             transPack.PickRateId = packToUnpalletise.PickRateId
             transPack.LastPackRemoved = burst
-            'Task: #20101201134348258 - waiting costs
+            'waiting costs
             transPack.PackagingTransTypeId = CInt(packagingMaterialTransType)
 
             Dim processObj As New TransactionManagerProcessObjects(mSysArgs, myDbTransaction, transHead)
@@ -554,7 +554,7 @@ Partial Public Class Pallet
                 transPack.PickRateId = packToUnpalletise.PickRateId
                 transPack.LastPackRemoved = transPackRemoved
 
-                'Task: #20101201134348258 - waiting costs
+                'waiting costs
                 transPack.PackagingTransTypeId = CInt(packagingMaterialTransType)
 
                 transCount = transCount + 1

@@ -216,7 +216,7 @@ Partial Public Class ReportDataFactory
         Dim showMarketHoldsColumns As Boolean
 
         For Each param As FilterParameter In args.FilterParameters
-            'for Bug 17935 "Report cannot find DespatchDate", Change param.Tablename =despatchRefTable;
+            'for "Report cannot find DespatchDate", Change param.Tablename =despatchRefTable;
             'despatchId and despatchDate filter parameter in the pallet report belong to despatchRefTable;
             'However, while extraSelectFormString should use the view View dbo.vw_PalletReport_DespatchPallet
             'which use latest despatch, the where clause in the sql query string should use despatchRefTable to obtain the latest DespatchDate;
@@ -442,7 +442,7 @@ Partial Public Class ReportDataFactory
 
         Using dbCommand = Torvovia.Core.Data.CreateCommand(sysArgs, transaction, args, selectOuterSQL, String.Empty, groupBy, orderBy)
             ' CommandTimeout is in seconds, so this allows ten minutes.
-            dbCommand.CommandTimeout = 600 'Bug 25818 Change Report generation Timeout from 180 to 600
+            dbCommand.CommandTimeout = 600 'Change Report generation Timeout from 180 to 600
             acRecordCount = DateAndTime.Timer
             palletReportData = Torvovia.Core.Data.ExecuteDataTable(sysArgs, transaction, dbCommand)
             System.Console.WriteLine(String.Format("Time taken: {0}", DateAndTime.Timer - acRecordCount))

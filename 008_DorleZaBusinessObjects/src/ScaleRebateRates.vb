@@ -418,7 +418,7 @@ Public Class ScaleRebateRates
             End If
 
             ' An Insert is no longer considered a New Record.
-            ' BugId 16307 - Ensure OldId is set correctly.
+            ' Ensure OldId is set correctly.
             '	using the value assigned by the PK field on SQL server or as it currently is
             OldId = ID
             mbIsNew = False

@@ -243,7 +243,6 @@ Public Class vw_CreditNotePalletSummary
             Using sqlCommand As DbCommand = Torvovia.Core.Data.CreateCommand(mSysArgs, mdbTransaction, filterArgs, sqlQuery, whereCondition, orderBy, groupBy)
                 result = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mdbTransaction, sqlCommand)
             End Using
-            ' #3039
             result.Columns.Add(New DataColumn("Gst", GetType(Double)) With {.DefaultValue = DBNull.Value})
 
             ' The Gst column is added after the fill, so it is the last column of the result,
@@ -286,7 +285,6 @@ Public Class vw_CreditNotePalletSummary
                         Continue For
                     End If
 
-                    ' #3444
                     Dim rowGst As Decimal = CDec(row.Item("Total")) * (rowGstRate / 100)
 
                     ' Gst is Total times the rate divided by 100, so the rate is a percentage, not

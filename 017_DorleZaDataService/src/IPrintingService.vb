@@ -493,7 +493,7 @@ Public Interface IPrintingService
     <OperationContract()>
     Function GetAppUsers() As DataTable
 
-    '#69115 example of passing in ByRef, which may subsequently be used at the redesign
+    'example of passing in ByRef, which may subsequently be used at the redesign
     <OperationContract()>
     Function GetPalletCardFormats(palletCardTypeId() As Integer, ByRef defaultPalletCardFormatIds As DataTable) As DataTable
 
@@ -795,7 +795,7 @@ Public Interface IPrintingService
     <OperationContract>
     Function GetSupplierIdByPackrunId(packrunId As Integer) As Integer
 
-    'Prepacking v1.0 (#46637)
+    'Prepacking v1.0
     <OperationContract()>
     Function UsePackagingTagsForPalletisation() As Boolean
 

@@ -176,7 +176,7 @@ Partial Public Class PrintingService
             ' rows when the table has no primary key. Each lookup uses this pallet's id, not
             ' the child ids.
             For Each dr As DataRow In dtTransHeader.Rows
-                'Code added otherwise main Outwards transaction not shown for the pallet, so dtTransDetail is nothing, so when the loop goes back second time, it crashes dtTransDetail.merge BUG 7233
+                'Code added otherwise main Outwards transaction not shown for the pallet, so dtTransDetail is nothing, so when the loop goes back second time, it crashes dtTransDetail.merge
                 If dtTransDetail Is Nothing OrElse dtTransDetail.Rows.Count = 0 Then
                     dtTransDetail = New TransHeader(_sysArgs).GetOutwardsTransDetailsDatasource("PalletID", pallet.Id, dr.NzInt("TransHeaderId"), CType(dr("TransTypeId"), DorleZa.Interfaces.DorleZaConstants.TransTypeIndex))
                 Else
@@ -520,7 +520,7 @@ Partial Public Class PrintingService
                     'Instead of standard Pallet.ValidatePalletConstraints 
                     'in case requires inwards weight is switched off, the system will just 
                     'receipt in existing pallet weight and we do not need to keep asking user for pallet weight 
-                    'which is not available on the pallet. BUG 7072
+                    'which is not available on the pallet.
                     pallet.ValidatePalletOperation(receipt)
 
 

@@ -372,7 +372,6 @@ Public Class ISODate
     End Function
 
     Shared Function TryParse(ByVal s As String, ByRef result As ISODate) As Boolean
-        ' issue 133
         If IsIsoDate(s) Then
 
             Try

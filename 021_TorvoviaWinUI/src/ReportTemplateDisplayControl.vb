@@ -1261,7 +1261,7 @@ Public Class ReportTemplateDisplayControl : Implements IHostGridViewControls : I
         ' mean the fields have been filtered by controls the Criteria folders and the layout was
         ' restored before first refresh completed.
         ' Now the field list is loaded restore the layout again after the first refresh with the full
-        ' field list (TFS 6216)
+        ' field list
         RaiseEvent FieldListLoaded(columnData)
         Me.RestoreLayoutAfterFirstRefresh = True
     End Sub

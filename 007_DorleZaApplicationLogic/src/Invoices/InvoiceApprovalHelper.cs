@@ -141,7 +141,7 @@ namespace DorleZa.ApplicationLogic.Invoices
             var invoiceApproval = new InvoiceApproval(_sysArgs, _dbTrans);
             var dtInvoiceApprovals = new DataTable();
 
-            //Case 178492: avoid SQL error "Cannot have more than 2100 parameters"
+            //avoid SQL error "Cannot have more than 2100 parameters"
             foreach (var batch in invoiceIds.InBatches(800))
             {
                 var fargs = new InvoiceApproval.FilterArguments();
@@ -170,7 +170,7 @@ namespace DorleZa.ApplicationLogic.Invoices
 
             var countApproved = 0;
 
-            //Case 178492: avoid SQL error "Cannot have more than 2100 parameters"
+            //avoid SQL error "Cannot have more than 2100 parameters"
             foreach (var batch in invoiceIds.InBatches(800))
             {
                 fargs.set_InvoiceIds("=", batch.ToList());

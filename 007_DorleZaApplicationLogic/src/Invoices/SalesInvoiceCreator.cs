@@ -40,7 +40,7 @@ namespace DorleZa.ApplicationLogic.Invoices
 
             foreach (Despatch desp in despatch)
             {
-                //Case #184595: Commissions on an Invoice Discounts spreadsheet are not matching in the sales invoice prepared.
+                //Commissions on an Invoice Discounts spreadsheet are not matching in the sales invoice prepared.
                 if (!InvoiceDespatch(ref errmsg,
                                      nDespatchId: Convert.ToInt32(desp.ID),
                                      dtProductLines: sinv.GetDespatchLines(Convert.ToInt32(desp.ID)),

@@ -225,7 +225,7 @@ Public Class BaseForm
         End If
 
         Try
-            If IsDisposed Then Exit Sub  ' Application exit task; should go into each form disposed method issue #39577
+            If IsDisposed Then Exit Sub  ' Application exit task; should go into each form disposed method
 
             If RememberSizeEnabled Then
                 ' The bounds of a form hosted inside a Panel are not saved. The same check in Load
@@ -623,7 +623,7 @@ Public Class BaseForm
                             Me.WindowState = FormWindowState.Maximized
                     End Select
                 Catch
-                    ' issue #31846 - form windowstate minimized not restored to maximized state
+                    ' form windowstate minimized not restored to maximized state
                 End Try
 
             Catch
@@ -668,7 +668,7 @@ Public Class BaseForm
         Set(value As Boolean)
             mbEnterKeyUsedAsTab = value
             Try
-                'Handle Me.AcceptButton to disable dotnet button firing issue #25525
+                'Handle Me.AcceptButton to disable dotnet button firing
                 With Me
                     ' Enter-as-tab clears AcceptButton so Enter moves focus instead of clicking
                     ' that button. Turning the option off does not restore it.
@@ -802,7 +802,7 @@ Public Class BaseForm
         ' mSysArgs must be set for the walk to run, although the walk itself goes through
         ' gRadBaseFormManager.SysArgs. IsTranslationOn relies on this check, because it reads
         ' mSysArgs without a null test.
-        If _WalkObjectsEnabled = False OrElse mSysArgs Is Nothing Then Exit Sub ' Enable only BaseFrom from Walking objects - Bug #29907
+        If _WalkObjectsEnabled = False OrElse mSysArgs Is Nothing Then Exit Sub ' Enable only BaseFrom from Walking objects
         Dim cancel As Boolean = False
         Dim translationIsOn As Boolean = IsTranslationOn()
         Try
@@ -931,10 +931,9 @@ Public Class BaseForm
 
 #Region "IGenericUIEvents Implemenation"
 
-    'VB6 Bug ID 09671 17/02/2009 Receive delete child request from object, and delete locally the specified child object
+    'Receive delete child request from object, and delete locally the specified child object
     Public Event DeleteChildRequest(ByVal sender As Object, ByVal e As Torvovia.Interfaces.DeleteChildRequestArguments)
 
-    'VB6 Bug ID 09671
     Private Sub objObjectEvents_evtDeleteChildRequest(ByVal sender As Object, ByVal e As Torvovia.Interfaces.DeleteChildRequestArguments) Handles objObjectEvents.evtDeleteChildRequest
         RaiseEvent DeleteChildRequest(sender, e)
     End Sub

@@ -120,13 +120,12 @@ namespace DorleZa.ApplicationLogic.ReinstatePacks
                     }
 
                     // then move them onto the target pallet ...
-                    var packNumbers = new List<string>();
-                    packNumbers = groupedPacks.Select(dr => dr.NzStr("PackNumber")).ToList();
+                    var packNumbers = groupedPacks.Select(dr => dr.NzStr("PackNumber")).ToList();
 
                     string message = string.Empty;
-                    bool bOk = true;
+                    bool validateOverfillQuantity = true;
                     destPallet.MovePacksToPallet(destPallet.LookupField, packNumbers, ref message, _dbTrans, null, false, false,
-                                                 DorleZaConstants.TransTypeIndex.MovePacksOnScreen, ref bOk);
+                                                 DorleZaConstants.TransTypeIndex.MovePacksOnScreen, ref validateOverfillQuantity);
 
                     if (!string.IsNullOrWhiteSpace(message))
                     {

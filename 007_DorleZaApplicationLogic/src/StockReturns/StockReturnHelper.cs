@@ -57,7 +57,7 @@ namespace DorleZa.ApplicationLogic.StockReturns
                 int newPalletId = 0;
                 string newPalletNumber = string.Empty;
 
-                var pack = new Pallet(_sysArgs, trans);
+                var pallet = new Pallet(_sysArgs, trans);
                 bool dockDoorReturn = false;
                 int nzPackagingSummaryPalletId = 0;
                 foreach (var pPMap in palletPackIds)
@@ -65,29 +65,29 @@ namespace DorleZa.ApplicationLogic.StockReturns
                     hasMissingPacks = false;
                     dockDoorReturn = false;
                     nzPackagingSummaryPalletId = 0;
-                    methodRes = pack.OpenRecord(pPMap.Key);
+                    methodRes = pallet.OpenRecord(pPMap.Key);
                     if (methodRes.Result != IMethodResult.MethodResultStatus.Successful)
                         throw new Exception(methodRes.ErrorMessage);
 
-                    var palletFacility = pack.FacilityId;
-                    var palletType = pack.PalletTypeId;
+                    var palletFacility = pallet.FacilityId;
+                    var palletType = pallet.PalletTypeId;
 
-                    pcount = pack.Packs.Count;
+                    pcount = pallet.Packs.Count;
 
                     var returnPacks = pPMap.Value;
 
                     if (returnPacks.Count() < pcount)
                         hasMissingPacks = true;
 
-                    if (pack.PalletStatusId == (int)PalletStatus.PalletStatusIndex.ReturnedDockDoor)
+                    if (pallet.PalletStatusId == (int)PalletStatus.PalletStatusIndex.ReturnedDockDoor)
                     {
                         dockDoorReturn = true;
                     }
-                    else if (pack.PalletStatusId != (int)PalletStatus.PalletStatusIndex.Instore)
-                        throw new Exception("Pallet: " + pack.LookupField + " must be instore to return.");
+                    else if (pallet.PalletStatusId != (int)PalletStatus.PalletStatusIndex.Instore)
+                        throw new Exception("Pallet: " + pallet.LookupField + " must be instore to return.");
 
                     if (!((palletFacility == -1 && dockDoorReturn) || (palletFacility == receiptFacilityId)))
-                        throw new Exception("Pallet: " + pack.LookupField + " must be at the correct facility to be returned.");
+                        throw new Exception("Pallet: " + pallet.LookupField + " must be at the correct facility to be returned.");
 
                     //Stock is returned from a partial customer load
                     if (hasMissingPacks && dockDoorReturn == false)
@@ -104,9 +104,9 @@ namespace DorleZa.ApplicationLogic.StockReturns
                     {
                         //UPDATE PALLET RECORD IN Pallet TRANS
                         var transPallet = transDetailHeader.CreateTransPallet();
-                        transPallet.PalletId = (int)pack.ID;
-                        transPallet.LookupField = pack.LookupField;
-                        transPallet.FullPalletNumber = pack.FullPalletNumber;
+                        transPallet.PalletId = (int)pallet.ID;
+                        transPallet.LookupField = pallet.LookupField;
+                        transPallet.FullPalletNumber = pallet.FullPalletNumber;
                         transPallet.PalletStatusId = (int)PalletStatus.PalletStatusIndex.ReturnedDockDoor;
                         transPallet.FacilityId = (int)Facility.DockdoorFacilityIndex.Dockdoor;
                         transPallet.InwardsReceiptId = receiptId;
@@ -116,25 +116,25 @@ namespace DorleZa.ApplicationLogic.StockReturns
                         
                         foreach (var packId in returnPacks)
                         {
-                            var pack2 = new Pack(_sysArgs);
+                            var pack = new Pack(_sysArgs);
                             var packFa = new Pack.FilterArguments();
                             packFa.set_Id("=", packId);
                             IEnumerable<string> packProperties = new List<string> { "PackID", "PackNumber", "PackStatusID" };
-                            methodRes = pack2.OpenRecordWithProperties(packFa, packProperties);
+                            methodRes = pack.OpenRecordWithProperties(packFa, packProperties);
                             if (methodRes.Result != IMethodResult.MethodResultStatus.Successful)
                             {
                                 errMsg = "Unable to open Pack record with ID " + packId.ToString() + " " + methodRes.ErrorMessage;
                                 throw new ApplicationException(errMsg);
                             }
-                            if (pack2.PackStatusId != (int)PackStatus.PackStatusIndex.Instore)
+                            if (pack.PackStatusId != (int)PackStatus.PackStatusIndex.Instore)
                             {
-                                errMsg = "Pack: " + pack2.LookupField + " must be instore to be returned.";
+                                errMsg = "Pack: " + pack.LookupField + " must be instore to be returned.";
                                 throw new ApplicationException(errMsg);
                             }
                             //UPDATE PACK RECORD IN PackTrans
                             var transPack = transDetailHeaderPack.CreateTransPack();
-                            transPack.PackId = (int)pack2.ID;
-                            transPack.LookupField = pack2.LookupField;
+                            transPack.PackId = (int)pack.ID;
+                            transPack.LookupField = pack.LookupField;
                             transPack.PackStatusId = (int)PackStatus.PackStatusIndex.Returned;
                             transPack.PalletId = pPMap.Key;
                             transPack.InwardsReceiptId = receiptId;
@@ -159,7 +159,7 @@ namespace DorleZa.ApplicationLogic.StockReturns
                         else
                             fa.set_Id("=", nzPackagingSummaryPalletId > 0 ? nzPackagingSummaryPalletId : pPMap.Key);
                         
-                        var dt = pack.FetchDataForReceiptTransaction(fa);
+                        var dt = pallet.FetchDataForReceiptTransaction(fa);
                         var ir = new InwardsReceipt(_sysArgs);
 
                         methodRes = ir.UpdatePalletPackagingSummary(receiptId, !dockDoorReturn, dt, receiptFacilityId, null, true);
@@ -203,7 +203,7 @@ namespace DorleZa.ApplicationLogic.StockReturns
             {
                 DataTable dt = null;
 
-                var _Pallet = new Pallet(_sysArgs, tran);
+                var sourcePallet = new Pallet(_sysArgs, tran);
                 int newPalletId = 0;
                 string newPalletNumber = "";
 
@@ -223,20 +223,20 @@ namespace DorleZa.ApplicationLogic.StockReturns
 
                 foreach (var palletPack in palletPacks)
                 {
-                    _Pallet.OpenRecordByPalletNumber(palletPack.Key);
-                    packagingSummaryPalletId = (int)_Pallet.ID;
-                    if (_Pallet.PalletStatusId != (int)PalletStatus.PalletStatusIndex.Instore)
+                    sourcePallet.OpenRecordByPalletNumber(palletPack.Key);
+                    packagingSummaryPalletId = (int)sourcePallet.ID;
+                    if (sourcePallet.PalletStatusId != (int)PalletStatus.PalletStatusIndex.Instore)
                     {
                         var pCount = palletPack.Select(x => x.NzInt("PackId")).Distinct().Count();
 
                         //some packs are going back
-                        if (_Pallet.get_PackCount(false) != pCount)
+                        if (sourcePallet.get_PackCount(false) != pCount)
                         {
-                            Pallet _newPallet = new Pallet(_sysArgs, tran);
+                            Pallet newPallet = new Pallet(_sysArgs, tran);
                             var packNumbers = palletPack.Select(s => s.NzStr("PackNumber")).ToList();
-                            var allPallets = _newPallet.GetPalletPacks((int)_Pallet.ID, false);
+                            var sourcePalletPacks = newPallet.GetPalletPacks((int)sourcePallet.ID, false);
                             var currentReturnPacks = new List<string>();
-                            foreach (DataRow dr in allPallets.Rows)
+                            foreach (DataRow dr in sourcePalletPacks.Rows)
                             {
                                 var packnumber = dr.NzStr("PackNumber");
                                 if (!packNumbers.Contains(packnumber))
@@ -246,12 +246,12 @@ namespace DorleZa.ApplicationLogic.StockReturns
                             }
 
                                 //create a new return pallet with currentReturnPacks as the original source pallet
-                                if (!(new Pallet(_sysArgs, tran).CreateNewPallet(_Pallet.PalletTypeId, ref errmsg, ref newPalletId, PalletStatus.PalletStatusIndex.ReturnedDockDoor, receiptId, tran, receiptFacilityId, "", "", ref newPalletNumber, "", (int)_Pallet.ID, "", true)))
+                                if (!(new Pallet(_sysArgs, tran).CreateNewPallet(sourcePallet.PalletTypeId, ref errmsg, ref newPalletId, PalletStatus.PalletStatusIndex.ReturnedDockDoor, receiptId, tran, receiptFacilityId, "", "", ref newPalletNumber, "", (int)sourcePallet.ID, "", true)))
                                     throw new ApplicationException(errmsg);
-                                _newPallet.OpenRecord(newPalletId);
-                                var _myPallet = new Pallet(_sysArgs, tran);
-                                bool _HasScannedMub = false;
-                                if (!(_myPallet.MovePacksToPallet(_newPallet.LookupField, currentReturnPacks, ref errmsg, tran, null, false, false, DorleZaConstants.TransTypeIndex.Transfer, ref _HasScannedMub, true, true, false, true, false, false)))
+                                newPallet.OpenRecord(newPalletId);
+                                var pallet = new Pallet(_sysArgs, tran);
+                                bool validateOverfillQuantity = false;
+                                if (!(pallet.MovePacksToPallet(newPallet.LookupField, currentReturnPacks, ref errmsg, tran, null, false, false, DorleZaConstants.TransTypeIndex.Transfer, ref validateOverfillQuantity, true, true, false, true, false, false)))
                                     throw new ApplicationException(errmsg);
                             }
                         }

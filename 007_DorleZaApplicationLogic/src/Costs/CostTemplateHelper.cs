@@ -41,8 +41,7 @@ namespace DorleZa.ApplicationLogic.Costs
 
         public IMethodResult CreateOperationalCostLines(BaseBusinessClass instance, List<int> templateIds, bool promptIfExists)
         {
-            var retv = CreateOperationalCostLines(instance as IOperationalCostClass, templateIds, _tran, promptIfExists);
-            return retv;
+            return CreateOperationalCostLines(instance as IOperationalCostClass, templateIds, _tran, promptIfExists);
         }
 
         public IMethodResult CreateOperationalCostLinesUsingTransaction(BaseBusinessClass instance, List<int> templateIds, bool promptIfExists)
@@ -55,10 +54,9 @@ namespace DorleZa.ApplicationLogic.Costs
                     return CreatePaymentAccountCostsFromTemplate(instance as PaymentAccount, templateIds);
                 }
 
-                var retv = Util.WrapActionInTransaction(_sysArgs, (tx) =>
+                return Util.WrapActionInTransaction(_sysArgs, (tx) =>
                     CreateOperationalCostLines(instance as IOperationalCostClass, templateIds, tx, promptIfExists)
                 , false);
-                return retv;
             }
             catch (Exception ex)
             {
@@ -187,10 +185,10 @@ namespace DorleZa.ApplicationLogic.Costs
                         }
                         else if (type == typeof(Despatch))
                         {
-                            var po = (Despatch)instance;
+                            var despatch = (Despatch)instance;
                             var cgCustomer = false;
                             var customer = new Customer(_sysArgs, tran);
-                            if (customer.OpenRecord(po.Order.CustomerId).Result == IMethodResult.MethodResultStatus.Success)
+                            if (customer.OpenRecord(despatch.Order.CustomerId).Result == IMethodResult.MethodResultStatus.Success)
                             {
                                 cgCustomer = customer.ChargeOperationalCosts;
                             }
@@ -410,11 +408,11 @@ namespace DorleZa.ApplicationLogic.Costs
                 retv = tpl.OpenRecord(templateId);
                 if (retv.Result != IMethodResult.MethodResultStatus.Success)
                     return retv;
-                var doZeroQty = true;
+                var promptIfExists = true;
                 foreach (OperationalCostTemplateLine line in tpl.OperationalCostTemplateLines)
                 {
                     if (line.DeletedDate < Constants.EmptyDateValue) continue;
-                    retv = CreatePaymentAccountCostFromTemplate(paymentAccount, line, ref doZeroQty);
+                    retv = CreatePaymentAccountCostFromTemplate(paymentAccount, line, ref promptIfExists);
                     if (!retv.IsSuccessful || retv.IsNone)
                     {
                         return retv;
@@ -499,11 +497,11 @@ namespace DorleZa.ApplicationLogic.Costs
                 retv = tpl.OpenRecord(templateId);
                 if (retv.Result != IMethodResult.MethodResultStatus.Success)
                     return retv;
-                var doZeroQty = true;
+                var promptIfExists = true;
                 foreach (OperationalCostTemplateLine line in tpl.OperationalCostTemplateLines)
                 {
                     if (line.DeletedDate < Constants.EmptyDateValue) continue;
-                    retv = CreatePaymentPoolCostFromTemplate(paymentPool, line, ref doZeroQty);
+                    retv = CreatePaymentPoolCostFromTemplate(paymentPool, line, ref promptIfExists);
                     if (!retv.IsSuccessful || retv.IsNone)
                     {
                         return retv;

@@ -33,22 +33,22 @@ namespace DorleZa.ApplicationLogic.Costs
                 switch (characteristic.CharacteristicTypeId)
                 {
                     case (int)CharacteristicType.CharacteristicTypeIndex.Brand:
-                        result += CompareIdValues(a.NzInt("BrandId"), (List<object>)characteristic.CharacteristicValueIds);
+                        result += CompareIdValues(a.NzInt("BrandId"), characteristic.CharacteristicValueIds);
                         break;
                     case (int)CharacteristicType.CharacteristicTypeIndex.GrowerMarketer:
-                        result += CompareIdValues(a.NzInt("MarketerId"), (List<object>)characteristic.CharacteristicValueIds);
+                        result += CompareIdValues(a.NzInt("MarketerId"), characteristic.CharacteristicValueIds);
                         break;
                     case (int)CharacteristicType.CharacteristicTypeIndex.Grade:
-                        result += CompareIdValues(a.NzInt("GradeId"), (List<object>)characteristic.CharacteristicValueIds);
+                        result += CompareIdValues(a.NzInt("GradeId"), characteristic.CharacteristicValueIds);
                         break;
                     case (int)CharacteristicType.CharacteristicTypeIndex.GrowingMethod:
-                        result += CompareIdValues(a.NzInt("GrowingMethodId"), (List<object>)characteristic.CharacteristicValueIds);
+                        result += CompareIdValues(a.NzInt("GrowingMethodId"), characteristic.CharacteristicValueIds);
                         break;
                     case (int)CharacteristicType.CharacteristicTypeIndex.PackType:
-                        result += CompareIdValues(a.NzInt("PackTypeId"), (List<object>)characteristic.CharacteristicValueIds);
+                        result += CompareIdValues(a.NzInt("PackTypeId"), characteristic.CharacteristicValueIds);
                         break;
                     case (int)CharacteristicType.CharacteristicTypeIndex.Variety:
-                        result += CompareIdValues(a.NzInt("VarietyId"), (List<object>)characteristic.CharacteristicValueIds);
+                        result += CompareIdValues(a.NzInt("VarietyId"), characteristic.CharacteristicValueIds);
                         break;
                     case (int)CharacteristicType.CharacteristicTypeIndex.HarvestDate:
                         result += CompareDateValues((DateTime)a["HarvestDate"], characteristic.FromDate, characteristic.ToDate);
@@ -57,40 +57,40 @@ namespace DorleZa.ApplicationLogic.Costs
                         result += CompareDateValues((DateTime)a["PackedOnDate"], characteristic.FromDate, characteristic.ToDate);
                         break;
                     case (int)CharacteristicType.CharacteristicTypeIndex.ProductSize:
-                        result += CompareIdValues(a.NzInt("ProductSizeId"), (List<object>)characteristic.CharacteristicValueIds);
+                        result += CompareIdValues(a.NzInt("ProductSizeId"), characteristic.CharacteristicValueIds);
                         break;
                     case (int)CharacteristicType.CharacteristicTypeIndex.Produce:
-                        result += CompareIdValues(a.NzInt("ProduceId"), (List<object>)characteristic.CharacteristicValueIds);
+                        result += CompareIdValues(a.NzInt("ProduceId"), characteristic.CharacteristicValueIds);
                         break;
                     case (int)CharacteristicType.CharacteristicTypeIndex.ItemBrand:
-                        result += CompareIdValues(a.NzInt("ItemBrandId"), (List<object>)characteristic.CharacteristicValueIds);
+                        result += CompareIdValues(a.NzInt("ItemBrandId"), characteristic.CharacteristicValueIds);
                         break;
                     case (int)CharacteristicType.CharacteristicTypeIndex.FruitLabel:
-                        result += CompareIdValues(a.NzInt("FruitLabelId"), (List<object>)characteristic.CharacteristicValueIds);
+                        result += CompareIdValues(a.NzInt("FruitLabelId"), characteristic.CharacteristicValueIds);
                         break;
                     case (int)CharacteristicType.CharacteristicTypeIndex.HandlingUnit:
-                        result += CompareIdValues(a.NzInt("HandlingUnitId"), (List<object>)characteristic.CharacteristicValueIds);
+                        result += CompareIdValues(a.NzInt("HandlingUnitId"), characteristic.CharacteristicValueIds);
                         break;
                     case (int)CharacteristicType.CharacteristicTypeIndex.Packrun:
-                        result += Math.Max(CompareIdValues(a.NzInt("PackrunId"), (List<object>)characteristic.CharacteristicValueIds), CompareIdValues(a.NzInt("TippedPackrunId"), (List<object>)characteristic.CharacteristicValueIds));
+                        result += Math.Max(CompareIdValues(a.NzInt("PackrunId"), characteristic.CharacteristicValueIds), CompareIdValues(a.NzInt("TippedPackrunId"), characteristic.CharacteristicValueIds));
                         break;
                     case (int)CharacteristicType.CharacteristicTypeIndex.Supplier:
-                        result += CompareIdValues(a.NzInt("SupplierId"), (List<object>)characteristic.CharacteristicValueIds);
+                        result += CompareIdValues(a.NzInt("SupplierId"), characteristic.CharacteristicValueIds);
                         break;
                     case (int)CharacteristicType.CharacteristicTypeIndex.ProductGroup:
-                        result += CompareIdValues(a.NzInt("ProductGroupId"), (List<object>)characteristic.CharacteristicValueIds);
+                        result += CompareIdValues(a.NzInt("ProductGroupId"), characteristic.CharacteristicValueIds);
                         break;
                     case (int)CharacteristicType.CharacteristicTypeIndex.Season:
-                        result += CompareIdValues(a.NzInt("SeasonId"), (List<object>)characteristic.CharacteristicValueIds);
+                        result += CompareIdValues(a.NzInt("SeasonId"), characteristic.CharacteristicValueIds);
                         break;
                     case (int)CharacteristicType.CharacteristicTypeIndex.SubVariety:
-                        result += CompareIdValues(a.NzInt("SubVarietyId"), (List<object>)characteristic.CharacteristicValueIds);
+                        result += CompareIdValues(a.NzInt("SubVarietyId"), characteristic.CharacteristicValueIds);
                         break;
                     case (int)CharacteristicType.CharacteristicTypeIndex.CustomerGroup:
-                        result += CompareIdValues(a.NzInt("CustomerGroupID"), (List<object>)characteristic.CharacteristicValueIds);
+                        result += CompareIdValues(a.NzInt("CustomerGroupID"), characteristic.CharacteristicValueIds);
                         break;
                     case (int)CharacteristicType.CharacteristicTypeIndex.Customer:
-                        result += CompareIdValues(a.NzInt("CustomerID"), (List<object>)characteristic.CharacteristicValueIds);
+                        result += CompareIdValues(a.NzInt("CustomerID"), characteristic.CharacteristicValueIds);
                         break;
                     case (int)CharacteristicType.CharacteristicTypeIndex.DespatchDate:
                         result += CompareDateValues((DateTime)a["DespatchDate"], characteristic.FromDate, characteristic.ToDate);
@@ -99,7 +99,7 @@ namespace DorleZa.ApplicationLogic.Costs
                         result += CompareDateValues((DateTime)a["OrderDate"], characteristic.FromDate, characteristic.ToDate);
                         break;
                     case (int)CharacteristicType.CharacteristicTypeIndex.HandlingUnitType:
-                        result += CompareIdValues(a.NzInt("HandlingUnitTypeId"), (List<object>)characteristic.CharacteristicValueIds);
+                        result += CompareIdValues(a.NzInt("HandlingUnitTypeId"), characteristic.CharacteristicValueIds);
                         break;
                 }
             }

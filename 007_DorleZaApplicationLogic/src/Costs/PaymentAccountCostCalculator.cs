@@ -95,14 +95,12 @@ namespace DorleZa.ApplicationLogic.Costs
                         }
                         int paymentAccountId = row.NzInt("PaymentAccountId");
                         int sundryCostTypeId = row.NzInt("SundryCostTypeId");
-                        int paoc = row.NzInt("PaymentAccountOperationalCostId");
+                        int paymentAccountOperationalCostId = row.NzInt("PaymentAccountOperationalCostId");
                         int chargeMethod = row.NzInt("ChargeMethodId");
 
                         OperationalCostCalculator calc = new OperationalCostCalculator(_sysArgs, _dbTrans);
 
-                        int despatchProductCharacteristicParentId = 7;
-
-                        var workTable = calc.ValidateDataRowsForOperationalCost(despatchProductCharacteristicParentId, sundryCostTypeId, paoc, productTable);
+                        var workTable = calc.ValidateDataRowsForOperationalCost((int)CharacteristicParent.CharacteristicParentIndex.PaymentAccountOperationalCost, sundryCostTypeId, paymentAccountOperationalCostId, productTable);
                         var dc = CalculateQuantityForPaymentAccountOperationalCost(chargeMethod, workTable);
                         foreach (var item in dc.Dictionary)
                         {
@@ -178,23 +176,22 @@ namespace DorleZa.ApplicationLogic.Costs
         {
             DictionaryHelper dc = new DictionaryHelper();
 
-            foreach (var i in sourceTable.Rows)
+            foreach (DataRow row in sourceTable.Rows)
             {
-                DataRow row = (DataRow)i;
-                int eProductId = row.NzInt("DespatchProductSummaryId");
-                if (eProductId <= 0)
+                int despatchProductSummaryId = row.NzInt("DespatchProductSummaryId");
+                if (despatchProductSummaryId <= 0)
                     continue;
 
                 switch (chargeMethodId)
                 {
                     case ChargeMethod.ChargeMethodEnum.Pallets:
-                        dc.Allocate(eProductId, row.NzDec("SoldUnits"));
+                        dc.Allocate(despatchProductSummaryId, row.NzDec("SoldUnits"));
                         break;
                     case ChargeMethod.ChargeMethodEnum.WeightNett:
-                        dc.Allocate(eProductId, row.NzDec("KgSold"));
+                        dc.Allocate(despatchProductSummaryId, row.NzDec("KgSold"));
                         break;
                     case ChargeMethod.ChargeMethodEnum.WeightTCE:
-                        dc.Allocate(eProductId, row.NzDec("TceSold"));
+                        dc.Allocate(despatchProductSummaryId, row.NzDec("TceSold"));
                         break;
 
                 }

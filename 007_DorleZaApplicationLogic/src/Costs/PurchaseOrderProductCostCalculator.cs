@@ -78,12 +78,12 @@ namespace DorleZa.ApplicationLogic.Costs
             if (result.Result != IMethodResult.MethodResultStatus.Good)
                 return result;
 
-            var cars = CalculateQuantityForProducts(inwardsReceiptId, purchaseOrderId, sundryCostTypeId, chargeMethodId, costLineId);
+            var productQuantities = CalculateQuantityForProducts(inwardsReceiptId, purchaseOrderId, sundryCostTypeId, chargeMethodId, costLineId);
 
-            decimal totalQuantity = cars.GetTotalQuantity();
+            decimal totalQuantity = productQuantities.GetTotalQuantity();
             if (totalQuantity > 0)
             {
-                foreach (var dc in cars.Dictionary)
+                foreach (var dc in productQuantities.Dictionary)
                 {
 
                     _businessObject.AddNew();
@@ -115,7 +115,6 @@ namespace DorleZa.ApplicationLogic.Costs
 
         public DictionaryHelper CalculateQuantityForProducts(int inwardsReceiptId, int purchaseOrderId, int sundryCostTypeId, int chargeMethodId, int costLineId)
         {
-            const int pallet = 3; // the parent table id for pallets
             var productQuantityList = new DictionaryHelper();
 
             if (chargeMethodId == ChargeMethod.ChargeMethodEnum.PercentGrossWholesale)
@@ -128,7 +127,7 @@ namespace DorleZa.ApplicationLogic.Costs
 
                 var dt = factory.ListAsDataTableFull(fargs);
 
-                var workTable = _costCalculator.ValidateDataRowsForOperationalCost(pallet, sundryCostTypeId, costLineId, dt);
+                var workTable = _costCalculator.ValidateDataRowsForOperationalCost((int)CharacteristicParent.CharacteristicParentIndex.PurchaseOrder, sundryCostTypeId, costLineId, dt);
 
                 var q = workTable.AsEnumerable().GroupBy(g => g.NzInt("ProductId"));
 
@@ -143,7 +142,7 @@ namespace DorleZa.ApplicationLogic.Costs
                 InwardsReceipt bo = new InwardsReceipt(_sysArgs, _dbTrans);
                 var dtx = bo.ListReceiptedPalletsDetails(inwardsReceiptId);
 
-                var workTable = _costCalculator.ValidateDataRowsForOperationalCost(pallet, sundryCostTypeId, costLineId, dtx);
+                var workTable = _costCalculator.ValidateDataRowsForOperationalCost((int)CharacteristicParent.CharacteristicParentIndex.PurchaseOrder, sundryCostTypeId, costLineId, dtx);
 
                 var filter = workTable.AsEnumerable().Where(dr => dr.NzInt("SourcePalletId") <= 0);
                 var shallowWorkTable = filter.CopyToDataTableElseClone();

@@ -66,12 +66,12 @@ namespace DorleZa.ApplicationLogic.StoredCosts
                     return mr;
                 }
 
-                DataTable paletLineTable = _dataProvider.FetchStoredCostCalculationData(filterArgs);
-                DeleteStoredCosts(paletLineTable, costArgs).ThrowIfError();
+                DataTable palletLineTable = _dataProvider.FetchStoredCostCalculationData(filterArgs);
+                DeleteStoredCosts(palletLineTable, costArgs).ThrowIfError();
 
                 DataTable costLineTable = _dataProvider.FetchCostsForCalculation(costArgs);
 
-                mr = RecalculatePalletLineStoredCosts(filterArgs, costLineTable, paletLineTable);
+                mr = RecalculatePalletLineStoredCosts(filterArgs, costLineTable, palletLineTable);
                 mr.ThrowIfError();
 
                 AfterRecalculate();
@@ -121,17 +121,17 @@ namespace DorleZa.ApplicationLogic.StoredCosts
                     ownsCalculation = true;
                 }
 
-                DataTable paletLineTable = _dataProvider.FetchStoredCostCalculationData(fargs);
+                DataTable palletLineTable = _dataProvider.FetchStoredCostCalculationData(fargs);
 
-                if (paletLineTable.Rows.Count == 0)
+                if (palletLineTable.Rows.Count == 0)
                 {
                     return new MethodResult(IMethodResult.MethodResultStatus.Success);
                 }
 
-                DeleteStoredCosts(paletLineTable).ThrowIfError();
+                DeleteStoredCosts(palletLineTable).ThrowIfError();
 
                 DataTable costLineTable = _dataProvider.FetchCostsForCalculation(new CostLineFilterArguments());
-                mr = RecalculatePalletLineStoredCosts(fargs, costLineTable, paletLineTable);
+                mr = RecalculatePalletLineStoredCosts(fargs, costLineTable, palletLineTable);
                 mr.ThrowIfError();
                 return mr;
             }
@@ -223,10 +223,10 @@ namespace DorleZa.ApplicationLogic.StoredCosts
                 return new MethodResult(IMethodResult.MethodResultStatus.Exception, $"Error deleting stored costs: {ex.Message}");
             }
 
-            return DeleteObseleteStoredCosts();
+            return DeleteObsoleteStoredCosts();
         }
 
-        private IMethodResult DeleteObseleteStoredCosts()
+        private IMethodResult DeleteObsoleteStoredCosts()
         {
             try
             {

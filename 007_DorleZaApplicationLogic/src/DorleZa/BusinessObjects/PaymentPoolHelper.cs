@@ -330,11 +330,11 @@ namespace DorleZa.BusinessObjects
             this._paymentPool = new PaymentPool(this._sysArgs);
             this._paymentPool.OpenRecord(this._paymentPoolId).ThrowIfError();
 
-            foreach (var dt in data.AsEnumerable().GroupBy(dr => { return dr.NzInt(this.PaymentLevelFieldName); }))
+            foreach (var levelGroup in data.AsEnumerable().GroupBy(dr => { return dr.NzInt(this.PaymentLevelFieldName); }))
             {
                 decimal gross = 0, deduction = 0;
 
-                foreach (var dataRow in dt)
+                foreach (var dataRow in levelGroup)
                 {
                     gross += dataRow.NzDec("GrossSalesAdj");
                     deduction += this.TruncateDecimal(costFields.Sum(cost => dataRow.NzDec(cost.AdjustedColumnName)), 3);
@@ -357,8 +357,8 @@ namespace DorleZa.BusinessObjects
 
         private string GetNextInvoiceNumber()
         {
-            int maxInvoiceNumber = new PaymentInvoice(this._sysArgs).ListAsPaymentInvoices().Select(inv => ((int)inv.ID)).DefaultIfEmpty(0).Max() + 1;
-            return maxInvoiceNumber.ToString("0000000");
+            int nextInvoiceNumber = new PaymentInvoice(this._sysArgs).ListAsPaymentInvoices().Select(inv => ((int)inv.ID)).DefaultIfEmpty(0).Max() + 1;
+            return nextInvoiceNumber.ToString("0000000");
         }
 
         private void PoolSalesPerTCE(DataTable data, List<CustomCost> costFields)

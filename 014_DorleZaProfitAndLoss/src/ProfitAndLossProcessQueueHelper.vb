@@ -321,8 +321,7 @@ Public Class ProfitAndLossProcessQueueHelper
     End Function
 
     Public Function RemovePalletLinesFromProcessQueue(ByVal dbTrans As DbTransaction, ByVal despatchIds As List(Of Int32)) As IMethodResult
-        Dim p2q As New BusinessObjects.BusinessObjectHelpers.StoredCostsProcessQueue(Me._sysArgs, dbTrans)
-        Return p2q.RemovePalletLinesFromQueueByDespatchIds(despatchIds)
+        Return New BusinessObjects.BusinessObjectHelpers.StoredCostsProcessQueue(Me._sysArgs, dbTrans).RemovePalletLinesFromQueueByDespatchIds(despatchIds)
     End Function
 
 End Class

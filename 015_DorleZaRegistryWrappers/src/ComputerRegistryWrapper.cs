@@ -16,7 +16,7 @@ namespace DorleZa.RegistryWrappers
     {
         public static void ClearCache()
         {
-            szReportPrinterName_Cache = "";
+            szTempPalletCardPrinterName_Cache = "";
             szLabelPrinterName_Cache = "";
         }
 
@@ -229,24 +229,24 @@ namespace DorleZa.RegistryWrappers
                 this.SetValue(SECTION_General, KEY_DefaultHardwarePeripheralId, value.ToString());
             }
         }
-        private static string szReportPrinterName_Cache;
-        private static string szReportPrinterName_CacheComputerName;
+        private static string szTempPalletCardPrinterName_Cache;
+        private static string szTempPalletCardPrinterName_CacheComputerName;
         public string TempPalletCardPrinterName
         {
             get
             {
-                if (string.IsNullOrEmpty(szReportPrinterName_Cache) | szReportPrinterName_Cache == null | szReportPrinterName_CacheComputerName != this.CurrentComputerName)
+                if (string.IsNullOrEmpty(szTempPalletCardPrinterName_Cache) | szTempPalletCardPrinterName_Cache == null | szTempPalletCardPrinterName_CacheComputerName != this.CurrentComputerName)
                 {
-                    szReportPrinterName_Cache = this.GetValue(SECTION_PrinterSetup, KEY_PrinterSetup_TempPalletCardName, "");
-                    szReportPrinterName_CacheComputerName = this.CurrentComputerName;
+                    szTempPalletCardPrinterName_Cache = this.GetValue(SECTION_PrinterSetup, KEY_PrinterSetup_TempPalletCardName, "");
+                    szTempPalletCardPrinterName_CacheComputerName = this.CurrentComputerName;
                 }
-                return szReportPrinterName_Cache;
+                return szTempPalletCardPrinterName_Cache;
             }
             set
             {
                 this.SetValue(SECTION_PrinterSetup, KEY_PrinterSetup_TempPalletCardName, value);
-                szReportPrinterName_Cache = value;
-                szReportPrinterName_CacheComputerName = this.CurrentComputerName;
+                szTempPalletCardPrinterName_Cache = value;
+                szTempPalletCardPrinterName_CacheComputerName = this.CurrentComputerName;
             }
         }
 

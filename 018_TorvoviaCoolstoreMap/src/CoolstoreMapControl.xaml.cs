@@ -222,8 +222,7 @@ namespace Torvovia.CoolstoreMap
 							case RowCodePosition.Left:
 								foreach (var row in roomArea.Rows)
 								{
-									var palletLoc = new PalletLocation();
-									palletLoc = new PalletLocation()
+									var palletLoc = new PalletLocation()
 									{
 										RoomAreaCode = roomArea.RoomAreaCode,
 										RowCode = row.RowCode,
@@ -238,8 +237,7 @@ namespace Torvovia.CoolstoreMap
 							case RowCodePosition.Right:
 								foreach (var row in roomArea.Rows)
 								{
-									var palletLoc = new PalletLocation();
-									palletLoc = new PalletLocation()
+									var palletLoc = new PalletLocation()
 									{
 										RoomAreaCode = roomArea.RoomAreaCode,
 										RowCode = row.RowCode,
@@ -278,12 +276,11 @@ namespace Torvovia.CoolstoreMap
 		/// </summary>
 		public void BuildRowCodeProbes()
 		{
-			var palletRectangle = new Border();
 			if (RowCodes != null && RowCodes.Count > 0)
 			{
 				foreach (var palletLocation in RowCodes)
 				{
-					palletRectangle = FindSelectedRectangle(palletLocation);
+					var palletRectangle = FindSelectedRectangle(palletLocation);
 					if (Probes != null && Probes.Contains(palletLocation))
                     {
                         InsertProbeAndLabel(palletLocation, palletRectangle);
@@ -301,14 +298,13 @@ namespace Torvovia.CoolstoreMap
 		/// </summary>
 		public void BuildRowCode()
 		{
-			var palletRectangle = new Border();
 			if (RowCodes == null)
 				RowCodes = new List<IGridLocation>();
 			if (RowCodes.Count > 0)
 			{
 				foreach (var palletLocation in RowCodes)
 				{
-					palletRectangle = FindSelectedRectangle(palletLocation);
+					var palletRectangle = FindSelectedRectangle(palletLocation);
 					InsertRowCode(palletLocation, palletRectangle);
 				}
 			}
@@ -833,17 +829,17 @@ namespace Torvovia.CoolstoreMap
 		{
 			foreach (var roomRowDefinition in rowList)
 			{
-				var row = new Border
+				var rowRectangle = new Border
 				{
 					Style = Resources["GridRowRectangle"] as Style
 				};
 
-				Grid.SetRow(row, Rows - roomRowDefinition.YLocation - 1 + startHeight);
-				Grid.SetColumn(row, roomRowDefinition.XLocation + startWidth);
-				Grid.SetRowSpan(row, roomRowDefinition.Height);
-				Grid.SetColumnSpan(row, roomRowDefinition.Width);
+				Grid.SetRow(rowRectangle, Rows - roomRowDefinition.YLocation - 1 + startHeight);
+				Grid.SetColumn(rowRectangle, roomRowDefinition.XLocation + startWidth);
+				Grid.SetRowSpan(rowRectangle, roomRowDefinition.Height);
+				Grid.SetColumnSpan(rowRectangle, roomRowDefinition.Width);
 
-				RoomAreaGrid.Children.Add(row);
+				RoomAreaGrid.Children.Add(rowRectangle);
 			}
 		}
 

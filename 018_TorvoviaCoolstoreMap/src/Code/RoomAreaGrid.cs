@@ -215,8 +215,7 @@ namespace Torvovia.CoolstoreMap.Code {
             foreach (var roomArea in roomAreas) {
                 var height = this.GetHeight(roomArea.PositionX, roomArea.PositionY - 1);
                 var width = this.GetWidth(roomArea.PositionX - 1, roomArea.PositionY);
-                var roomAreaDoor = new RoomAreaDoor(roomArea, rows, cols, width, height);
-                roomAreaDoors.Add(roomAreaDoor);
+                roomAreaDoors.Add(new RoomAreaDoor(roomArea, rows, cols, width, height));
             }
             return roomAreaDoors;
         }

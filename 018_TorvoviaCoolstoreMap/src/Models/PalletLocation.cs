@@ -24,7 +24,7 @@ namespace Torvovia.CoolstoreMap.Models {
         }
 
         public void AddFieldToLabel(ref string labelText, bool insertNewLine, params string[] fieldValues) {
-            var addSeperator = true;
+            var isFirstField = true;
             foreach (var fieldValue in fieldValues) {
                 if (!string.IsNullOrEmpty(fieldValue)) {
                     if (insertNewLine) {
@@ -32,11 +32,11 @@ namespace Torvovia.CoolstoreMap.Models {
                     }
                     insertNewLine = false;
 
-                    if (!addSeperator) {
+                    if (!isFirstField) {
                         labelText += " - ";
                     }
                     labelText += fieldValue;
-                    addSeperator = false;
+                    isFirstField = false;
                 }
             }
         }

@@ -121,9 +121,9 @@ namespace DorleZa.BusinessObjects
             {
                 switch (this._paymentPool.PaymentLevelId)
                 {
-                    case 1: return "SupplierId";
-                    case 2: return "SupplierModuleId";
-                    case 3: return "PackrunId";
+                    case (int)PaymentLevel.PaymentLevelIndex.Supplier: return "SupplierId";
+                    case (int)PaymentLevel.PaymentLevelIndex.SupplierModule: return "SupplierModuleId";
+                    case (int)PaymentLevel.PaymentLevelIndex.Packrun: return "PackrunId";
                     default: throw new InvalidOperationException("Invalid payment level.");
                 }
             }
@@ -189,11 +189,11 @@ namespace DorleZa.BusinessObjects
 
                     switch (this._paymentPool.PaymentLevelId)
                     {
-                        case 2:
+                        case (int)PaymentLevel.PaymentLevelIndex.SupplierModule:
                             paymentLevelField = "SupplierModuleId";
                             break;
 
-                        case 3:
+                        case (int)PaymentLevel.PaymentLevelIndex.Packrun:
                             paymentLevelField = "PackrunId";
                             break;
                     }
@@ -205,9 +205,9 @@ namespace DorleZa.BusinessObjects
                         invArgs.set_PaymentPoolId("=", this._paymentPoolId);
                         switch (this._paymentPool.PaymentLevelId)
                         {
-                            case 1: invArgs.set_SupplierId("=", levelGroup.Key); break;
-                            case 3: invArgs.set_PackrunId("=", levelGroup.Key); break;
-                            case 2: invArgs.set_SupplierModuleId("=", levelGroup.Key); break;
+                            case (int)PaymentLevel.PaymentLevelIndex.Supplier: invArgs.set_SupplierId("=", levelGroup.Key); break;
+                            case (int)PaymentLevel.PaymentLevelIndex.Packrun: invArgs.set_PackrunId("=", levelGroup.Key); break;
+                            case (int)PaymentLevel.PaymentLevelIndex.SupplierModule: invArgs.set_SupplierModuleId("=", levelGroup.Key); break;
                         }
 
                         result = invoice.OpenRecordByFilterArguments(invArgs);
@@ -217,8 +217,8 @@ namespace DorleZa.BusinessObjects
                             invoice.AddNew();
                             invoice.PaymentPoolId = this._paymentPoolId;
                             invoice.SupplierId = levelGroup.First().NzInt("SupplierId");
-                            invoice.SupplierModuleId = this._paymentPool.PaymentLevelId == 2 ? levelGroup.Key : (this._paymentPool.PaymentLevelId == 3 ? levelGroup.First().NzInt("SupplierModuleId") : -1);
-                            invoice.PackrunId = this._paymentPool.PaymentLevelId == 3 ? levelGroup.Key : -1;
+                            invoice.SupplierModuleId = this._paymentPool.PaymentLevelId == (int)PaymentLevel.PaymentLevelIndex.SupplierModule ? levelGroup.Key : (this._paymentPool.PaymentLevelId == (int)PaymentLevel.PaymentLevelIndex.Packrun ? levelGroup.First().NzInt("SupplierModuleId") : -1);
+                            invoice.PackrunId = this._paymentPool.PaymentLevelId == (int)PaymentLevel.PaymentLevelIndex.Packrun ? levelGroup.Key : -1;
                             invoice.InvoiceDate = DateTime.Now;
                             switch (Registry.AppReg(this._sysArgs, dbTran).InvoiceNumberFormatId)
                             {
@@ -227,12 +227,12 @@ namespace DorleZa.BusinessObjects
 
                                     switch (this._paymentPool.PaymentLevelId)
                                     {
-                                        case 2:
+                                        case (int)PaymentLevel.PaymentLevelIndex.SupplierModule:
                                             invoice.SupplierModuleId = levelGroup.Key;
                                             invoice.InvoiceNumber = string.Format("{0} {1}", invoice.PaymentPool.PaymentPoolDescription, invoice.SupplierModule.SupplierModuleCode);
                                             break;
 
-                                        case 3:
+                                        case (int)PaymentLevel.PaymentLevelIndex.Packrun:
                                             invoice.PackrunId = levelGroup.Key;
                                             invoice.SupplierModuleId = levelGroup.First().NzInt("SupplierModuleId");
                                             invoice.InvoiceNumber = string.Format("{0} {1}", invoice.PaymentPool.PaymentPoolDescription, invoice.Packrun.DescriptionField);
@@ -262,7 +262,7 @@ namespace DorleZa.BusinessObjects
                             continue;
                         }
 
-                        if (Registry.AppReg(this._sysArgs, dbTran).UsePackrunDateAsInvoiceDate && this._paymentPool.PaymentLevelId == 3)
+                        if (Registry.AppReg(this._sysArgs, dbTran).UsePackrunDateAsInvoiceDate && this._paymentPool.PaymentLevelId == (int)PaymentLevel.PaymentLevelIndex.Packrun)
                         {
                             invoice.InvoiceDate = invoice.Packrun.StartDateTime;
                         }
@@ -402,7 +402,7 @@ namespace DorleZa.BusinessObjects
             IMethodResult result = new MethodResult(IMethodResult.MethodResultStatus.Successful);
 
             bool payByPackrun = Registry.AppReg(supplierPayment.SysArgs, supplierPayment.DbTransaction).PayByPackrun;
-            if (payByPackrun && this._paymentPool.PaymentLevelId == 3)
+            if (payByPackrun && this._paymentPool.PaymentLevelId == (int)PaymentLevel.PaymentLevelIndex.Packrun)
             {
                 switch (row.NzInt("PackrunPaymentTypeId"))
                 {

@@ -16,7 +16,7 @@ namespace DorleZa.RegistryWrappers
 				return FormatDate(GetText(SECTION_General, KEY_PackagingMaterialLastExportDate, "31/12/2099"));
 			}
 			set {
-				SetText(SECTION_General, KEY_PackagingMaterialLastExportDate, value.ToString("d/M/yyyy h:mm:ss tt", System.Globalization.DateTimeFormatInfo.InvariantInfo));
+				SetText(SECTION_General, KEY_PackagingMaterialLastExportDate, FormatDateText(value));
 			}
 		}
 

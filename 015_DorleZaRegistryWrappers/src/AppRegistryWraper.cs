@@ -650,7 +650,7 @@ namespace DorleZa.RegistryWrappers
             }
             set
             {
-                SetText(SECTION_General, KEY_OperationalCostServiceSendTime, value.ToString("d/M/yyyy h:mm:ss tt", System.Globalization.DateTimeFormatInfo.InvariantInfo));
+                SetText(SECTION_General, KEY_OperationalCostServiceSendTime, FormatDateText(value));
             }
         }
 
@@ -662,7 +662,7 @@ namespace DorleZa.RegistryWrappers
             }
             set
             {
-                SetText(SECTION_General, KEY_LatestBCInventoryExport, value.ToString("d/M/yyyy h:mm:ss tt", System.Globalization.DateTimeFormatInfo.InvariantInfo));
+                SetText(SECTION_General, KEY_LatestBCInventoryExport, FormatDateText(value));
             }
         }
 
@@ -792,7 +792,7 @@ namespace DorleZa.RegistryWrappers
             }
             set
             {
-                SetText(SECTION_General, KEY_FirstDayOfPacking, value.ToString("d/M/yyyy h:mm:ss tt", System.Globalization.DateTimeFormatInfo.InvariantInfo));
+                SetText(SECTION_General, KEY_FirstDayOfPacking, FormatDateText(value));
             }
         }
 

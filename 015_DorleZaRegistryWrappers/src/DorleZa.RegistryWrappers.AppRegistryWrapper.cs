@@ -410,7 +410,7 @@ namespace DorleZa.RegistryWrappers
             }
             set
             {
-                SetText(SECTION_General, KEY_CM_LastPalletImportDate, value.ToString("d/M/yyyy h:mm:ss tt", System.Globalization.DateTimeFormatInfo.InvariantInfo));
+                SetText(SECTION_General, KEY_CM_LastPalletImportDate, FormatDateText(value));
             }
         }
 
@@ -529,6 +529,12 @@ namespace DorleZa.RegistryWrappers
             }
         }
 
+        /// <summary>The text that FormatDate reads back first, whatever the culture.</summary>
+        private static string FormatDateText(DateTime value)
+        {
+            return value.ToString("d/M/yyyy h:mm:ss tt", System.Globalization.DateTimeFormatInfo.InvariantInfo);
+        }
+
         public DateTime FormatDate(string dateString)
         {
             DateTime tempDT;
@@ -611,7 +617,7 @@ namespace DorleZa.RegistryWrappers
             }
             set
             {
-                SetText(SECTION_General, KEY_ProcessQueueServiceSendTime, value.ToString("d/M/yyyy h:mm:ss tt", System.Globalization.DateTimeFormatInfo.InvariantInfo));
+                SetText(SECTION_General, KEY_ProcessQueueServiceSendTime, FormatDateText(value));
             }
         }
         public bool ShowPalletCardReprintConfirmation
@@ -648,7 +654,7 @@ namespace DorleZa.RegistryWrappers
             }
             set
             {
-                SetText(SECTION_General, KEY_InstoreProductSummaryCalculatorLastRun, value.ToString("d/M/yyyy h:mm:ss tt", System.Globalization.DateTimeFormatInfo.InvariantInfo));
+                SetText(SECTION_General, KEY_InstoreProductSummaryCalculatorLastRun, FormatDateText(value));
             }
         }
 
@@ -785,7 +791,7 @@ namespace DorleZa.RegistryWrappers
             }
             set
             {
-                SetText(SECTION_General, KEY_StoredCostServiceCalculationTime, value.ToString("d/M/yyyy h:mm:ss tt", System.Globalization.DateTimeFormatInfo.InvariantInfo));
+                SetText(SECTION_General, KEY_StoredCostServiceCalculationTime, FormatDateText(value));
             }
         }
         public bool CalculateOperationalCostsViaService

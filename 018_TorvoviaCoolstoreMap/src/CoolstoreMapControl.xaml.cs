@@ -712,7 +712,6 @@ namespace Torvovia.CoolstoreMap
 		{
 			foreach (var probeLocation in Probes?.ToList() ?? new List<IGridLocation>())
 				RemoveProbe(probeLocation);
-			Probes?.Clear();
 		}
 		#endregion
 

@@ -19,7 +19,7 @@ Public Class PackrunOriginalReceiptLocator
         ' Ids of zero or below are rejected before any query runs.
         If packrunId <= 0 Then Throw New ArgumentException("Invalid packrun")
 
-        Return LocateUsingRecursion(packrunId, Nothing)
+        Return LocateUsingRecursion(packrunId, New List(Of Integer) From {packrunId})
     End Function
 
     Private Function LocateUsingRecursion(packedPackrunId As Integer,
@@ -65,7 +65,7 @@ Public Class PackrunOriginalReceiptLocator
                 processedRunIds.Add(packedPackrunGroup.Key)
                 receipts.AddRange(LocateUsingRecursion(packedPackrunGroup.Key, processedRunIds.AsEnumerable().ToList()))
             End If
-            processedRunIds?.Clear()
+            processedRunIds?.Remove(packedPackrunGroup.Key)
         Next
 
         Return receipts

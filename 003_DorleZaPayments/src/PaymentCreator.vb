@@ -545,7 +545,7 @@ Public Class PaymentCreator
 
         Using sqlCmd = Torvovia.Core.Data.CreateCommandIgnoreCreatingWhere(sysArgs.Db, dbTrans, Nothing, sql)
             Dim dt As DataTable = Torvovia.Core.Data.ExecuteDataTable(sysArgs, dbTrans, sqlCmd)
-            Dim queryResults = dt.AsEnumerable.Select(Function(dr) dr.NzInt("PaymentAccountPaymentId")).Distinct().ToList()
+            Dim queryResults = dt.AsEnumerable.Select(Function(dr) dr.NzInt("PaymentInvoiceId")).Distinct().ToList()
             Return queryResults
         End Using
     End Function
@@ -609,7 +609,7 @@ Public Class PaymentCreator
             End Using
 
         Catch ex As Exception
-            Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
+            Return New MethodResult(ex)
         End Try
 
         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)

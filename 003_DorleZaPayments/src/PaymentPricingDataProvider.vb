@@ -70,7 +70,7 @@ Public Class PaymentPricingDataProvider
 
 
     Public Function FetchProgressPricingInvoiceDataSource(ByVal fargs As IFilterArguments) As DataTable
-        Dim data As DataTable = New vw_PaymentPricingProgressInvoice(_sysArgs, Nothing).FetchPaymentInvoiceLines(PaymentAccountPaymentId, Payment.PaymentDate, fargs)
+        Dim data As DataTable = New vw_PaymentPricingProgressInvoice(_sysArgs, _dbTrans).FetchPaymentInvoiceLines(PaymentAccountPaymentId, Payment.PaymentDate, fargs)
         AddRequiredColumnsToDataTable(data)
         Return data
     End Function

@@ -11,11 +11,11 @@ Module HttpClientExtensions
         Dim response = New HttpResponseMessage()
 
         Try
-            ' This blocks on the async send. If the send throws, the blank response created above
-            ' is returned, and its default status is 200 OK with no content.
+            ' This blocks on the async send. If the send throws, the exception is passed on
+            ' to the caller instead of returning the blank response created above.
             response = client.SendAsync(request).Result
         Catch ex As Exception
-
+            Throw
         End Try
 
         Return response

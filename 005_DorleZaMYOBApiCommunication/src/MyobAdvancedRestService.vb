@@ -44,7 +44,12 @@ Public Class MyobAdvancedRestService
 
         ' Login throws if the sign-in status is not success, so a failed sign-in stops
         ' construction.
-        Login(username, password, company, branch)
+        Try
+            Login(username, password, company, branch)
+        Catch
+            _httpClient.Dispose()
+            Throw
+        End Try
     End Sub
 
     ''' <summary>
@@ -104,8 +109,11 @@ Public Class MyobAdvancedRestService
     Private Sub IDisposable_Dispose() Implements IDisposable.Dispose
         ' Logout has to go out before the client is disposed, because it needs the same client and
         ' its session cookie.
-        _httpClient.PostAsync(GetUri(ApiOperations.Logout), New ByteArrayContent(New Byte() {})).Wait()
-        _httpClient.Dispose()
+        Try
+            _httpClient.PostAsync(GetUri(ApiOperations.Logout), New ByteArrayContent(New Byte() {})).Wait()
+        Finally
+            _httpClient.Dispose()
+        End Try
     End Sub
 
     Public Function GetUri(operation As ApiOperations) As String

@@ -102,7 +102,11 @@ Public Class MyobSupplierHandler
         Else
 
             'If the supplier doesn't already exist we need to convert the business account in MYOB into a supplier
-            Dim existingSupplierJson = Me.GetSpecific(service, json.VendorID, errMsg)
+            Dim existingSupplierJson As MyobAdvancedJson_Supplier = Nothing
+            Dim lookup = Me.LookupSupplier(service, json.VendorID, existingSupplierJson, errMsg)
+            If Not lookup.IsSuccessStatusCode AndAlso lookup.StatusCode <> HttpStatusCode.NotFound Then
+                Return lookup
+            End If
             If (existingSupplierJson Is Nothing) Then
 
                 Dim result2 = businessHandler.ConvertToSupplier(service, busAcctJson, errMsg)
@@ -122,7 +126,11 @@ Public Class MyobSupplierHandler
     Public Function Delete(service As MyobAdvancedRestService, json As MyobAdvancedJson_Supplier, ByRef errMsg As String) As HttpResponseMessage Implements IBaseApiHandler(Of MyobAdvancedJson_Supplier).Delete
 
         'Delete only if the item exists
-        Dim exJson = Me.GetSpecific(service, json.VendorID, errMsg)
+        Dim exJson As MyobAdvancedJson_Supplier = Nothing
+        Dim lookup = Me.LookupSupplier(service, json.VendorID, exJson, errMsg)
+        If Not lookup.IsSuccessStatusCode AndAlso lookup.StatusCode <> HttpStatusCode.NotFound Then
+            Return lookup
+        End If
         If (exJson IsNot Nothing) Then
 
             Dim url = service.GetUri(MyobAdvancedRestService.ApiOperations.Suppliers)
@@ -140,6 +148,19 @@ Public Class MyobSupplierHandler
             'Immitate a successful deletion
             Return New Http.HttpResponseMessage(HttpStatusCode.OK)
         End If
+    End Function
+
+    Private Function LookupSupplier(service As MyobAdvancedRestService, classID As String, ByRef existing As MyobAdvancedJson_Supplier, ByRef errMsg As String) As HttpResponseMessage
+        existing = Nothing
+        Dim url = service.GetUri(MyobAdvancedRestService.ApiOperations.Suppliers)
+        url += "/" + classID
+        Dim result = service.AuthenticatedGet(url)
+        If (result.IsSuccessStatusCode) Then
+            existing = JsonSerialisationHelper.GetJsonObject(Of MyobAdvancedJson_Supplier)(result)
+        ElseIf result.StatusCode <> HttpStatusCode.NotFound Then
+            errMsg = "Error getting Supplier: " + service.GetResponseErrorMessage(result)
+        End If
+        Return result
     End Function
 
 End Class

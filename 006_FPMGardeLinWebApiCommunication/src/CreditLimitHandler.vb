@@ -1,6 +1,6 @@
 Public Class CreditLimitHandler
 	''' <summary>
-	''' Returns Nothing for any non-success status.
+	''' Returns Nothing and sets errMsg for any non-success status.
 	''' </summary>
 	Public Function GetCreditLimits(ByVal webApiHelper As WebApiCommunicationHelper, ByVal customerCode As String, ByVal currencyCode As String, ByRef errMsg As String) As CreditLimitJson
 		With webApiHelper
@@ -10,6 +10,7 @@ Public Class CreditLimitHandler
 			If response.IsSuccessStatusCode Then
 				Return JsonSerialisationHelper.GetJsonObject(Of CreditLimitJson)(response)
 			Else
+				errMsg = "Error getting Credit Limits: " + WebApiCommunicationHelper.GetResponseErrorMessage(response)
 				Return Nothing
 			End If
 		End With

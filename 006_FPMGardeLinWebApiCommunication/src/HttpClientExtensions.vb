@@ -12,11 +12,11 @@ Module HttpClientExtensions
         }
         Dim response = New HttpResponseMessage
         Try
-            ' This blocks on the async send. If the send throws, the empty response created above
-            ' is returned instead of the exception.
+            ' This blocks on the async send. If the send throws, the exception is passed on
+            ' to the caller.
             response = client.SendAsync(request).Result
         Catch ex As Exception
-
+            Throw
         End Try
         Return response
     End Function

@@ -34,6 +34,7 @@ Public Class InwardsReceiptHandler
         Public Property PalletId As Integer = 0
         Public Property PackrunId As Integer = 0
         Public Property Weight As Decimal = 0
+        Public Property Reference As String = String.Empty
         Public Property PartPallets As New List(Of PartPallet)
         Public ReadOnly Property TotalWeight As Decimal
             Get
@@ -57,8 +58,8 @@ Public Class InwardsReceiptHandler
             Dim total = Me.PartPallets.AsEnumerable.Where(Function(part) part.PackrunId = packrunId AndAlso part.Reference = reference).Sum(Function(part) part.BinRatio)
             ' The root takes 1 minus the sum of the rounded part ratios, so the shares in a
             ' tree always add to exactly 1. With three equal pallets, the parts get 0.3333
-            ' each and the root gets 0.3334. The root's Reference is not compared here.
-            If Me.PackrunId = packrunId Then
+            ' each and the root gets 0.3334. The root's Reference is compared as well.
+            If Me.PackrunId = packrunId AndAlso Me.Reference = reference Then
                 Return total + (1 - Me.PartPallets.AsEnumerable.Sum(Function(part) part.BinRatio))
             Else
                 Return total
@@ -235,6 +236,7 @@ Public Class InwardsReceiptHandler
                 rv.PalletId = palletId
                 rv.Weight = dr.NzDec("Weight")
                 rv.PackrunId = dr.NzInt("PackrunId")
+                rv.Reference = dr.NzStr("Reference")
             Else
                 rv.PartPallets.Add(New PartPallet With {.PalletId = palletId,
                                                         .Weight = dr.NzDec("Weight"),
@@ -272,7 +274,7 @@ Public Class InwardsReceiptHandler
     Public Async Function Export() As Task(Of IMethodResult)
         Me.ReportExportProgress(0,
                                       $"Beginning supplier receipts export to GardeLin ...")
-        Dim result As IMethodResult = New MethodResult(IMethodResult.MethodResultStatus.Successful)
+        Dim result As IMethodResult = New MethodResult(IMethodResult.MethodResultStatus.FailedWithWarning, "There are no inward receipts with bins to export.")
         Try
             Dim connection As New GardeLinApiConnection(Me._sysArgs)
             For Each Item As GardeLinApiConnection In connection.ListAsGardeLinApiConnections
@@ -286,10 +288,10 @@ Public Class InwardsReceiptHandler
                 ' Get each table of data
 
                 Dim dtInwardsReceipts = GetInwardsReceiptData(_sysArgs, Item, uinwardsReceiptIds)
-                ' If any one connection has no receipts, the throw ends the whole loop, and
-                ' later connections are not exported.
+                ' If a connection has no receipts, it is skipped and later connections are
+                ' still exported.
                 If dtInwardsReceipts Is Nothing OrElse dtInwardsReceipts.Rows.Count = 0 Then
-                    Throw New DataException($"There are no inward receipts with bins to export.")
+                    Continue For
                 End If
                 Dim dtTippedSummaries = GetTippedSummaryData(_sysArgs, Item, upackrunIds)
 

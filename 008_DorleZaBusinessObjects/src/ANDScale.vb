@@ -26,6 +26,7 @@ Public Class ANDScale
             ' CRLF becomes "+00001.2kg".
             input = input.Replace(vbCrLf, "")
             input = input.Replace(vbCr, "")
+            input = input.Replace(vbLf, "")
 
             ' Negative readings, starting with "-", are returned as invalid rather than parsed.
             If input.StartsWith("+") = False OrElse _

@@ -634,6 +634,7 @@ Public Class AccountingBranch
 
 
                         .ClearFilterParameters()
+                        .Id() = accountsAssignedId
 
                         ' Test add:
                         ' Add assigned accounts to claim when  the link does not already exist
@@ -659,6 +660,7 @@ Public Class AccountingBranch
 
                         accountsAssignedId = CType(accountsAssignedId, Integer)
                         .ClearFilterParameters()
+                        .Id() = accountsAssignedId
 
                         If Me.RecordExists(accountsFilterArgs) Then
                             Me.EnforceDelete = True

@@ -449,6 +449,7 @@ Public Class AccountingSystem
                     For idx As Integer = 0 To unCheckedValues.Length - 1
                         Dim ValueId As Integer = CInt(unCheckedValues(idx))
                         .ClearFilterParameters()
+                        .Id("=") = ValueId
                         If RecordExists(filterArgs) Then
                             'enforce deletion if child records are dependent on this table
                             Me.EnforceDelete = True
@@ -616,7 +617,7 @@ Public Class AccountingSystem
             Case ClientTypeIndex.Generator, ClientTypeIndex.WebService
                 Dim ret As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, ret.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.rdo_Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.rdo_Delete, value)
                     ret.Result = IMethodResult.MethodResultStatus.ENM_Success
                     Return ret
                 Else

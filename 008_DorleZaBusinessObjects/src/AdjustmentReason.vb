@@ -510,6 +510,7 @@ Imports System.ComponentModel.DataAnnotations
             Dim value As Integer = CInt(unCheckedValues(iCount))
             With mvarFilterArgs
                 .ClearFilterParameters()
+                .Id = value
             End With
 
             'remove row if one exists

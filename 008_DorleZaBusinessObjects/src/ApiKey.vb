@@ -452,6 +452,7 @@ Public Class ApiKey
             For I = 0 To unCheckedValues.Length - 1
                 Dim specificIdValue As Integer = CInt(unCheckedValues(I))
                 .ClearFilterParameters()
+                .Id = specificIdValue
                 'Remove record from database
                 If Not RecordExists(filterArgs) Then Continue For
                 Me.EnforceDelete = True

@@ -567,6 +567,7 @@ Public Class AttributeType : Inherits Torvovia.Core.BaseBusinessClass
                         Dim recordId As Integer = CType(unCheckedValues(n), Integer)
 
                         .ClearFilterParameters()
+                        .Id = recordId
 
                         If Me.RecordExists(args) = True Then
 
@@ -740,7 +741,7 @@ Public Class AttributeType : Inherits Torvovia.Core.BaseBusinessClass
                 Dim rslt As New Torvovia.Core.MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rslt.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.OnDelete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.OnDelete, value)
                     End If
                     rslt.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -804,7 +805,7 @@ Public Class AttributeType : Inherits Torvovia.Core.BaseBusinessClass
                 Catch ex As Exception
                     'Handle  the error if you can, otherwise just return the system error.
                     If TypeOf ex Is SqlClient.SqlException Then
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then 'Handle foreign key errors
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then 'Handle foreign key errors
                             Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

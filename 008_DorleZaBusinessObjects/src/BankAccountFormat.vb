@@ -699,6 +699,7 @@ Public Class BankAccountFormat
 					For i As Integer = 0 To unCheckedValues.Length - 1
 						lngValue = unCheckedValues(i)
 						.ClearFilterParameters()
+						.Id("=") = lngValue
 						REM 'Is this record in the database?
 						If RecordExists(filterargs) Then
 							REM 'Yes - Delete it
@@ -983,7 +984,7 @@ Public Class BankAccountFormat
 				Catch ex As Exception
 
 					REM 'Check for foreign key violation, and send back a instructive error message if found.
-					If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+					If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					Else
 						Return New MethodResult("Error Deleting 'Bank Account Format' Record: " & ex.Message, ex)

@@ -322,7 +322,7 @@ Public Overrides Function SaveRecord(ByVal broadCastEvents As Boolean) As IMetho
                 ' entry or a broadcast.
                 If Me.HasChanges = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Try
-                    Dim command As System.Data.Common.DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
+                    Using command As System.Data.Common.DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
 
                     Dim returnValue As Integer = Data.ExecuteNonQuery(mSysArgs, mDbTransaction, command)
                     'If record has not been updated then notify user and return.
@@ -352,6 +352,7 @@ End If
                     OldId = ID
                     mbIsNew = False
                     methodResult.Result = IMethodResult.MethodResultStatus.Successful
+                    End Using
                 Catch ex As Exception
                     methodResult = New MethodResult("Error Saving Banking Export Format", ex)
                 End Try
@@ -380,6 +381,7 @@ Public Overrides Function SaveCheckedListData(datObject As Torvovia.Interfaces.I
                 For i As Integer = 0 To checkedValues.Length - 1
                     Dim checkedId As Integer = CInt(checkedValues(i))
                     .ClearFilterParameters()
+                    .Id = checkedId
                     If RecordExists(filterArgs) = False Then
                         AddNew()
                         ' Each save runs without broadcasting. The first failure returns at
@@ -394,6 +396,7 @@ Public Overrides Function SaveCheckedListData(datObject As Torvovia.Interfaces.I
                 For i As Integer = 0 To unCheckedValues.Length - 1
                     Dim BankingExportFormatId As Integer = CInt(unCheckedValues(i))
                     .ClearFilterParameters()
+                    .Id = BankingExportFormatId
 
                     If RecordExists(filterArgs) = True Then
                         ' EnforceDelete stays True on this object after the loop. A later
@@ -603,11 +606,11 @@ Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             Catch ex As Exception
-                ' A SqlException with this ErrorCode is reported through the foreign key
+                ' A SqlException with this error number is reported through the foreign key
                 ' constraint message. Any other failure gets the generic delete message.
                 If TypeOf ex Is System.Data.SqlClient.SqlException Then
                     With CType(ex, System.Data.SqlClient.SqlException)
-                        If .ErrorCode = -2146232060 Then Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
+                        If .Number = 547 Then Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End With
             End If
         Return New MethodResult("Error Deleting 'Banking Export Format' Record: " & ex.Message, ex)

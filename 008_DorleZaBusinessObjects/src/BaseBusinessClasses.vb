@@ -117,7 +117,7 @@ Partial Public Class MasterDetailOrderedPalletDataProvider
 		Dim orderID = args.FilterParameters.Where(Function(fp) fp.FieldName = "OrderID").Select(Function(fp) CInt(fp.FieldValue)).FirstOrDefault
 		Dim filter = New vw_OrderedPalletDetails.FilterArguments
 		filter.OrderId("=") = orderID
-		Dim dt As DataTable = New vw_OrderedPalletDetails(_sysArgs, Nothing).ListAsDataTable(args)
+		Dim dt As DataTable = New vw_OrderedPalletDetails(_sysArgs, Nothing).ListAsDataTable(filter)
 
 		' Rows are grouped on Pallet, and master and detail are related on that same column.
 		Return GetDataSetFromDataTable(dt, {"Pallet"}, "Pallet", "Pallet")
@@ -125,6 +125,7 @@ Partial Public Class MasterDetailOrderedPalletDataProvider
 
 	Public Overrides Function GetDataSetFromDataTable(ByVal dt As System.Data.DataTable, ByVal groupFields() As String, masterRelationField As String, detailRelationField As String) As System.Data.DataSet
 		Dim masterTable As DataTable = dt.Clone
+		masterTable.Columns(TotalWeightFieldName).DataType = GetType(String)
 		Dim col As DataColumn = New DataColumn(TotalQuantityFieldName, GetType(String))
 		col.DefaultValue = 0
 		masterTable.Columns.Add(col)
@@ -358,7 +359,7 @@ Public Class BulkInsertHelper
 			End If
 		Next
 
-		Return AddRow(bo, row, False)
+		Return AddRow(bo, row, validateRow)
 	End Function
 
 	Private Function GetDataTableForBulkInsert(bo As rBaseBusinessClass) As DataTable
@@ -404,9 +405,7 @@ Public Class BulkInsertHelper
 			Dim conn As SqlClient.SqlConnection = _dbTrans.Connection
 			bulkCopy = New SqlClient.SqlBulkCopy(conn, SqlClient.SqlBulkCopyOptions.KeepIdentity, _dbTrans)
 		Else
-			Dim conn As SqlClient.SqlConnection = Me.Db.CreateConnection
-			conn.Open()
-			bulkCopy = New SqlClient.SqlBulkCopy(conn)
+			bulkCopy = New SqlClient.SqlBulkCopy(Me.Db.ConnectionString)
 		End If
 
 		' SqlBulkCopy parses the name itself, so brackets are stripped: "[dbo].[Pallet]"
@@ -422,8 +421,11 @@ Public Class BulkInsertHelper
 		Next
 		' The timeout is 600 seconds, against the default of 30, to allow large copies.
 		bulkCopy.BulkCopyTimeout = 600
-		bulkCopy.WriteToServer(bulkData)
-		bulkCopy.Close()
+		Try
+			bulkCopy.WriteToServer(bulkData)
+		Finally
+			bulkCopy.Close()
+		End Try
 	End Sub
 
 	Public Sub WriteBulkRecordsToTempTable(ByVal tempTableName As String, ByVal tableToInsert As DataTable, ByVal columnsToIgnore As String())
@@ -451,9 +453,7 @@ Public Class BulkInsertHelper
 			Dim conn As SqlClient.SqlConnection = _dbTrans.Connection
 			bulkCopy = New SqlClient.SqlBulkCopy(conn, SqlClient.SqlBulkCopyOptions.KeepIdentity, _dbTrans)
 		Else
-			Dim conn As SqlClient.SqlConnection = Me.Db.CreateConnection
-			conn.Open()
-			bulkCopy = New SqlClient.SqlBulkCopy(conn)
+			bulkCopy = New SqlClient.SqlBulkCopy(Me.Db.ConnectionString)
 		End If
 		Return bulkCopy
 	End Function

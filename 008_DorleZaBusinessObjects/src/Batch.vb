@@ -755,6 +755,7 @@ Public Class Batch
                     For idx As Integer = 0 To unCheckedValues.Length - 1
                         elementId = CInt(unCheckedValues(idx))
                         .ClearFilterParameters()
+                        .Id = elementId
 
                         If Me.RecordExists(filterArgs) Then
 
@@ -1047,7 +1048,7 @@ Public Class Batch
 
                     Catch ex As Exception
                         'Catch the foreign key constraint violation sql error and return constant error message.  UI will gracefully handle...
-                        If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         Else
                             ' Any other exception, SQL or not, is returned with its message
@@ -2023,7 +2024,7 @@ Public Class Batch
 
                     ' Only planting markets current at Now are copied. Later changes to the
                     ' planting's markets do not flow into batches already created.
-                    plantingMarkets = New PlantingMarket(sysArgs).ListAsPlantingMarketsByPlantingId(CInt(oPlanting.ID), Now)
+                    plantingMarkets = New PlantingMarket(sysArgs, trans).ListAsPlantingMarketsByPlantingId(CInt(oPlanting.ID), Now)
 
                     For Each oPlantingMarket As PlantingMarket In plantingMarkets
                         Dim oBatchMarket As New BatchMarket(sysArgs, trans)

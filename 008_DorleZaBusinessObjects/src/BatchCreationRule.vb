@@ -619,6 +619,7 @@ Public Class BatchCreationRule
                     For index As Integer = 0 To unCheckedValues.Length - 1
                         intId = CInt(unCheckedValues(index))
                         .ClearFilterParameters()
+                        .Id("=") = intId
                         If RecordExists(datRecordFilterArgs) Then
                             EnforceDelete = True  'Cascade associated children
                             datMethodResult = DeleteRecordsByFilterArguments(datRecordFilterArgs, False, True)

@@ -212,7 +212,8 @@ Public Class BatchMarket
         Me.EnforceDelete = True
         ' Existing links for the batch are removed first, so after success the batch is linked
         ' only to marketIds. The delete does not broadcast and ignores warnings.
-        Me.DeleteRecordsByBatchId(newBatchId, False, True)
+        Dim deleteResult As IMethodResult = Me.DeleteRecordsByBatchId(newBatchId, False, True)
+        If deleteResult.Result <> IMethodResult.MethodResultStatus.Successful Then Return deleteResult
 
         ' An empty marketIds leaves the batch with no links and still returns Successful. Every
         ' id, duplicates included, goes through its own AddNew and SaveRecord.
@@ -789,10 +790,14 @@ Public Class BatchMarket
                         Dim checkedId As Integer = CInt(checkedValues(i))
                         '--Using Filter Arguments to set Filter values and check if record is found 
                         .ClearFilterParameters()
+                        .BatchId("=") = iParentId
+                        .MarketId("=") = checkedId
                         If Me.RecordExists(filterArgs) Then
                             'Nothing to do
                         Else
                             Me.AddNew()
+                            Me.BatchId = iParentId
+                            Me.MarketId = checkedId
                             ' Rows are saved without a broadcast. The first failed save returns at
                             ' once, and earlier saves stay in place.
                             Dim mr As IMethodResult = Me.SaveRecord(False)
@@ -804,6 +809,8 @@ Public Class BatchMarket
                     For k As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CInt(unCheckedValues(k))
                         .ClearFilterParameters()
+                        .BatchId("=") = iParentId
+                        .MarketId("=") = unCheckedId
                         If Me.RecordExists(filterArgs) Then
                             ' EnforceDelete is set before each delete and is left set on this
                             ' instance afterwards.

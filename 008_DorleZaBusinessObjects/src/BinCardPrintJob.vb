@@ -627,7 +627,7 @@ Public Class BinCardPrintJob
                 End If
 
                 Try
-                    Dim dbCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
+                    Using dbCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
 
 
                     Dim returnedRows As Integer = ExecuteNonQuery(Me.mSysArgs, Me.mDbTransaction, dbCommand)
@@ -665,6 +665,7 @@ Public Class BinCardPrintJob
 
                     mbIsNew = False
                     ret.Result = IMethodResult.MethodResultStatus.Successful
+                    End Using
 
                 Catch ex As Exception
                     ' An exception leaves mbIsNew, OldId and the row's change state as they
@@ -720,6 +721,7 @@ Public Class BinCardPrintJob
                         Dim othersideId As Integer = CInt(unCheckedValues(i))
 
                         .ClearFilterParameters()
+                        .Id("=") = othersideId
 
                         If RecordExists(fArgs) Then
                             EnforceDelete = True
@@ -966,13 +968,12 @@ Public Class BinCardPrintJob
 
                 Try
                     ret = OpenRecord(value)
+                    If ret.Result <> IMethodResult.MethodResultStatus.Successful Then Return ret
 
                     ' Check to see if this record has already been soft deleted...
                     If (Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction)) And Not Me.EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
-
-                    If ret.Result <> IMethodResult.MethodResultStatus.Successful Then Return ret
 
                     ' Check to see if it's ok to delete...
                     ret = Me.DeleteRecordOK(value, True)

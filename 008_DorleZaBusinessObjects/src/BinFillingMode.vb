@@ -505,7 +505,7 @@ Public Property BinFillingModeDescription() As String
                 End If
 
                 Try
-                    Dim dbCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
+                    Using dbCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
 
                     ' Zero rows means the update found no row with this Id and stamp.
                     ' ReOpenRequired tells the caller to reload before trying again.
@@ -525,6 +525,7 @@ Public Property BinFillingModeDescription() As String
                         'Update the TimeStamp.
                         mDataRow(FieldNames.ConcurTimeStamp) = mDb.GetParameterValue(dbCommand, FieldNames.ConcurTimeStamp)
                     End If
+                    End Using
 
                     SaveRecordAudit(rAction)
 
@@ -599,6 +600,7 @@ Public Property BinFillingModeDescription() As String
                     For index As Integer = 0 To unCheckedValues.Length - 1
                         Dim childId As Integer = CType(unCheckedValues(index), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = childId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays True on this object after the loop. Later
                             ' DeleteRecord calls on the same instance skip the already-deleted
@@ -872,9 +874,9 @@ Public Property BinFillingModeDescription() As String
 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' Only a SqlException with this ErrorCode gets the foreign-key message from
+                    ' Only a SqlException with error number 547 gets the foreign-key message from
                     ' CoreApplication. Every other failure is reported with its own message.
-                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Bin Filling Mode' Record: " & ex.Message, ex)

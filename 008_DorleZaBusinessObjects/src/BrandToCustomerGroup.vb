@@ -486,14 +486,25 @@ Public Class BrandToCustomerGroup
         End Select
 
         Dim iParentId As Integer = parentId
+        Dim parentIsBrand As Boolean = parentObjectTypeName IsNot Nothing AndAlso parentObjectTypeName.EndsWith(GetType(DorleZa.DapperObjects.BusinessObjects.Brand).Name)
         Dim filterArgs As New FilterArguments()
         With filterArgs
             Dim i As Integer
             For i = 0 To checkedValues.Length - 1
                 Dim currValue As Integer = checkedValues(i)
                 .ClearFilterParameters()
+                If parentIsBrand Then
+                    .BrandId("=") = iParentId : .CustomerGroupId("=") = currValue
+                Else
+                    .CustomerGroupId("=") = iParentId : .BrandId("=") = currValue
+                End If
                 If RecordExists(filterArgs) = False Then
                     AddNew()
+                    If parentIsBrand Then
+                        BrandId = iParentId : CustomerGroupId = currValue
+                    Else
+                        CustomerGroupId = iParentId : BrandId = currValue
+                    End If
                     Dim res As IMethodResult = SaveRecord(False)
                     If res.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return res
@@ -503,6 +514,11 @@ Public Class BrandToCustomerGroup
             For i = 0 To unCheckedValues.Length - 1
                 Dim currValue As Integer = unCheckedValues(i)
                 .ClearFilterParameters()
+                If parentIsBrand Then
+                    .BrandId("=") = iParentId : .CustomerGroupId("=") = currValue
+                Else
+                    .CustomerGroupId("=") = iParentId : .BrandId("=") = currValue
+                End If
                 If RecordExists(filterArgs) = True Then
                     Me.EnforceDelete = True
                     Dim res As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -601,18 +617,18 @@ Public Class BrandToCustomerGroup
     End Function
 
     ''' <summary>
-    ''' Checks only for 0. Duplicates and concurrency are checked in
+    ''' Checks only for unset ids (0 or below). Duplicates and concurrency are checked in
     ''' ValidateRecordUsingDatabase.
     ''' </summary>
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         Dim _ValidateResult As New List(Of IValidateRecordResult)
 
-        If CustomerGroupId = 0 Then
+        If CustomerGroupId <= 0 Then
             'Add Error to the Collection. 
             _ValidateResult.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Customer Group must be specified."))
         End If
 
-        If Me.BrandId = 0 Then
+        If Me.BrandId <= 0 Then
             'Add Error to the Collection. 
             _ValidateResult.Add(New ValidateRecordResult("BrandId", "Brand must be specified."))
         End If
@@ -1329,7 +1345,7 @@ Public Class BrandToCustomerGroup
             ' two foreign keys default to -1, the value the CustomerGroup and Brand properties
             ' treat as "give a blank record".
             col = New DataColumn("BrandToCustomerGroupId", GetType(Integer)) : col.DefaultValue = 0 : .Columns.Add(col)
-            ' ValidateRecord rejects only 0, so the -1 default passes that check.
+            ' ValidateRecord rejects 0 and below, so the -1 default fails that check.
             col = New DataColumn("CustomerGroupId", GetType(Integer)) : col.DefaultValue = -1 : .Columns.Add(col)
             col = New DataColumn("BrandId", GetType(Integer)) : col.DefaultValue = -1 : .Columns.Add(col)
             col = New DataColumn("DeletedDate", GetType(DateTime)) : col.DefaultValue = Constants.EmptyDateValue : .Columns.Add(col)

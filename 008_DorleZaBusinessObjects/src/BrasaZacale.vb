@@ -22,11 +22,10 @@ Public Class BrasaZacale
             ' "kg" the start index is negative and the reading is invalid.
             input = input.Substring(lastIndex - 9, 8)
 
-            If Not IsNumeric(input) Then
+            Dim weight As Double
+            If Not Double.TryParse(input, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, weight) Then
                 Throw New Exception
             End If
-
-            Dim weight As Double = input
 
             returnValue = New IHardwarePeripheralInputHandler.InputResult With {.Weight = weight, .Valid = True}
         Catch ex As Exception

@@ -218,8 +218,8 @@ Public Class BulkTransactionManager
     End Function
 
     Private Function WriteBulkRecords(ByRef bulkInsertDt As DataTable) As Boolean
+        Dim con As SqlClient.SqlConnection = Nothing
         Try
-            Dim con As SqlClient.SqlConnection
             Dim bulkOp As Z.BulkOperations.BulkOperation
             ' Inside a caller's transaction the bulk copy shares its connection. Otherwise it
             ' opens its own connection.
@@ -246,6 +246,8 @@ Public Class BulkTransactionManager
             bulkOp.BulkInsert(bulkInsertDt)
         Catch ex As Exception
             Throw ex
+        Finally
+            If _trans Is Nothing AndAlso con IsNot Nothing Then con.Dispose()
         End Try
         Return True
     End Function
@@ -306,6 +308,7 @@ Public Class BulkTransactionManager
             If command.Parameters.Count > 2000 Then
                 Torvovia.Core.Data.ExecuteNonQuery(_sysArgs, _trans, command)
                 command = New SqlClient.SqlCommand("")
+                filterArgs.ClearFilterParameters()
                 i = 0
             End If
         Next
@@ -329,7 +332,7 @@ Public Class BulkTransactionManager
             ' ReturnId keeps its name because one output parameter serves the whole command.
             If match = "@ReturnId" Then Continue For
             Dim newParameterName = match & i
-            commandText = commandText.Replace(match, newParameterName)
+            commandText = Regex.Replace(commandText, Regex.Escape(match) & "(?![a-zA-Z0-9])", newParameterName)
             Dim propertyValue = busObj.GetPropertyValue(match.Remove(0, 1), Nothing)
             ' If a name with "ID" finds no property, it is retried with "Id".
             If propertyValue Is Nothing AndAlso match.Contains("ID") Then

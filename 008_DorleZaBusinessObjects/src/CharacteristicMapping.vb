@@ -12,7 +12,7 @@ Public Class CharacteristicMapping
 
         ''' <summary>
         ''' Two mappings match if they have the same item id, or the same number of
-        ''' characteristics where every type id in x also occurs in y.
+        ''' characteristics where every type id in x also occurs in y and every type id in y also occurs in x.
         ''' </summary>
         Public Overloads Function Equals(x As CharacteristicMapping, y As CharacteristicMapping) As Boolean Implements IEqualityComparer(Of CharacteristicMapping).Equals
             If x.MappingObjectId = y.MappingObjectId Then
@@ -27,13 +27,18 @@ Public Class CharacteristicMapping
                     Return False
                 End If
             Next
+            For Each characteristic In y.Characteristics
+                If x.Characteristics.Select(Function(a) a.CharacteristicTypeId).Contains(characteristic.CharacteristicTypeId) = False Then
+                    Return False
+                End If
+            Next
             Return True
         End Function
 
         Public Overloads Function GetHashCode(obj As CharacteristicMapping) As Integer Implements IEqualityComparer(Of CharacteristicMapping).GetHashCode
-            ' The hash joins the type ids in their sequence order, e.g. types 3 and 7 give
-            ' "3,7".
-            Return String.Join(",", obj.Characteristics.Select(Function(a) a.CharacteristicTypeId)).GetHashCode
+            ' Mappings match either by item id or by characteristic types, so no field can
+            ' separate them; all mappings share one hash and Equals decides.
+            Return 0
         End Function
 
     End Class

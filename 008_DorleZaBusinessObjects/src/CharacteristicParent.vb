@@ -582,6 +582,7 @@ Imports Torvovia.Interfaces
                         targetObjectId = unCheckedValues(cnt)
 
                         .ClearFilterParameters()
+                        .Id("=") = targetObjectId
 
                         ' if it is present then remove it
                         If RecordExists(filterArgs) Then
@@ -747,7 +748,7 @@ Imports Torvovia.Interfaces
 
         ' CHECK UNIQUES 
 
-        If RecordCount(filterArgs) > 0 Then
+        If Not SkipDbUniquesness AndAlso RecordCount(filterArgs) > 0 Then
             errors.Add(New ValidateRecordResult(FieldNames.CharacteristicParentDescription, "A record with this Description already exists.  Note: " & _
               "Check for any deleted record(s) which may conflict and reactivate if necessary."))
         End If
@@ -795,7 +796,7 @@ Imports Torvovia.Interfaces
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myMethodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     myMethodResult.Result = IMethodResult.MethodResultStatus.Pass
                 Else

@@ -515,6 +515,7 @@ Public Class CharacteristicType
                     ' Delete the unchecked elements
                     For Each iId As Integer In unCheckedValues
                         .ClearFilterParameters()
+                        .Id("=") = iId
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

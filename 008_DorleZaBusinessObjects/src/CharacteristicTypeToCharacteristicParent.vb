@@ -443,6 +443,7 @@ Imports System.ComponentModel.DataAnnotations
                 Return result
             Case Else
                 Dim filterId As Integer = CInt(parentId)
+                Dim parentIsCharacteristicParent As Boolean = parentObjectTypeName = "CharacteristicParent"
                 Dim filterArgs As New CharacteristicTypeToCharacteristicParent.FilterArguments
 
                 With filterArgs
@@ -451,11 +452,15 @@ Imports System.ComponentModel.DataAnnotations
                     For index As Integer = 0 To checkedValues.Length - 1
                         Dim itemId As Integer = CInt(checkedValues(index))
                         .ClearFilterParameters()
+                        .CharacteristicTypeId() = If(parentIsCharacteristicParent, itemId, filterId)
+                        .CharacteristicParentId() = If(parentIsCharacteristicParent, filterId, itemId)
 
                         If Not RecordExists(filterArgs) Then
                             ' AddNew replaces the current row, so any record loaded in this
                             ' instance is discarded by this loop.
                             Me.AddNew()
+                            Me.CharacteristicTypeId = If(parentIsCharacteristicParent, itemId, filterId)
+                            Me.CharacteristicParentId = If(parentIsCharacteristicParent, filterId, itemId)
                             Dim returnValue As IMethodResult = SaveRecord(False)
                             ' Processing stops at the first failure. Links already saved or
                             ' deleted by earlier iterations are not undone by this method.
@@ -465,6 +470,8 @@ Imports System.ComponentModel.DataAnnotations
                     For index As Integer = 0 To unCheckedValues.Length - 1
                         Dim itemId As Integer = CInt(unCheckedValues(index))
                         .ClearFilterParameters()
+                        .CharacteristicTypeId() = If(parentIsCharacteristicParent, itemId, filterId)
+                        .CharacteristicParentId() = If(parentIsCharacteristicParent, filterId, itemId)
 
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays True on this instance after the loop, so
@@ -638,7 +645,7 @@ Imports System.ComponentModel.DataAnnotations
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.rsDelete, value)
                     DeleteRecord = New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then 'Returns -2146232060 when a Foreign Key Constraint error occurs
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then 'Number is 547 when a Foreign Key Constraint error occurs
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Characteristic Type To Characteristic Parent' Record: " & ex.Message, ex)

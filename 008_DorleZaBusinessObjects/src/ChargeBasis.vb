@@ -674,6 +674,7 @@ Partial Public Class ChargeBasis
 
                 ' Check if a record already exists:
                 .ClearFilterParameters()
+                .Id = _id
                 If RecordExists(filterArgs) = False Then
 
                     ' Create the record if it did not already exist:
@@ -695,6 +696,7 @@ Partial Public Class ChargeBasis
 
                 ' Check if a record already exists:
                 .ClearFilterParameters()
+                .Id = _id
 
                 If RecordExists(filterArgs) Then
 
@@ -989,8 +991,8 @@ Partial Public Class ChargeBasis
         Catch ex As Exception
             ' issue a foreign key constraint error if required, otherwise return the error
             If TypeOf (ex) Is SqlException Then
-                If DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
-                    ' An SqlException with this error code is reported through
+                If DirectCast(ex, SqlException).Number = 547 Then
+                    ' An SqlException with this error number is reported through
                     ' CreateForeignKeyConstraintErrorMessage. Any other failure gets the
                     ' generic message below.
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)

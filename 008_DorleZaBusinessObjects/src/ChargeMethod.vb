@@ -774,6 +774,7 @@ Public Class ChargeMethod
                     Next
                     For Each i As Integer In unCheckedValues
                         .ClearFilterParameters()
+                        .Id = i
                         If Me.RecordExists(oArgs) Then
                             'delete the record using ID.
                             Me.EnforceDelete = True
@@ -1692,7 +1693,7 @@ Public Class ChargeMethod
             ' PerKGTipped gives Kgs and PerPallet gives Units.
             Case ChargeMethodIndex.PerKgPacked, ChargeMethodIndex.PerKgSold, ChargeMethodIndex.PerKgReceived, ChargeMethodIndex.PerKgFromPackrun, ChargeMethodIndex.PerKGTipped
                 Return UnitType.Kgs
-            Case ChargeMethodIndex.PerTCE, ChargeMethodIndex.PerTCETipped, ChargeMethodIndex.PerTCEPacked, ChargeMethodIndex.Despatchtce, ChargeMethodIndex.Creditedtce
+            Case ChargeMethodIndex.PerTCE, ChargeMethodIndex.PerTCETipped, ChargeMethodIndex.PerTCEPacked, ChargeMethodIndex.Despatchtce, ChargeMethodIndex.Creditedtce, ChargeMethodIndex.Debitedtce
                 Return UnitType.Tces
             Case Else
                 Return UnitType.Units

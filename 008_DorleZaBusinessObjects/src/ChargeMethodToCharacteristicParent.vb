@@ -543,6 +543,7 @@ Public Class ChargeMethodToCharacteristicParent
                 Dim findResult As Torvovia.Interfaces.IMethodResult
                 ' CInt throws for a parentId that is not numeric, before any row is touched.
                 Dim theParentId As Integer = CInt(parentId)
+                Dim parentIsCharacteristicParent As Boolean = parentObjectTypeName = "CharacteristicParent"
                 Dim filterargs As ChargeMethodToCharacteristicParent.FilterArguments
                 filterargs = New ChargeMethodToCharacteristicParent.FilterArguments()
                 With filterargs
@@ -550,9 +551,13 @@ Public Class ChargeMethodToCharacteristicParent
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim checkedValue As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .ChargeMethodId = If(parentIsCharacteristicParent, checkedValue, theParentId)
+                        .CharacteristicParentId = If(parentIsCharacteristicParent, theParentId, checkedValue)
                         'WORM Table - check if same record exists
                         If Me.RecordExists(filterargs) = False Then
                             Me.AddNew()
+                            Me.ChargeMethodId = If(parentIsCharacteristicParent, checkedValue, theParentId)
+                            Me.CharacteristicParentId = If(parentIsCharacteristicParent, theParentId, checkedValue)
                             findResult = Me.SaveRecord(False)
                             ' Inserts run before deletes. The first failing save or delete ends
                             ' the pass and returns its result, and changes already made stay in
@@ -566,6 +571,8 @@ Public Class ChargeMethodToCharacteristicParent
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedValue As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .ChargeMethodId = If(parentIsCharacteristicParent, unCheckedValue, theParentId)
+                        .CharacteristicParentId = If(parentIsCharacteristicParent, theParentId, unCheckedValue)
                         If Me.RecordExists(filterargs) = True Then
                             Me.EnforceDelete = True
                             findResult = Me.DeleteRecordsByFilterArguments(filterargs, False, True)
@@ -706,6 +713,7 @@ Public Class ChargeMethodToCharacteristicParent
                 Try
 
                     rResult = Me.OpenRecord(value)
+                    If rResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK Then Return rResult
                     ' A DeletedDate before the server date counts as already deleted. Unless
                     ' EnforceDelete is set, the call then returns OK without touching the
                     ' database, so deleting the same link twice does nothing more.
@@ -713,7 +721,6 @@ Public Class ChargeMethodToCharacteristicParent
                         'Record has already been deleted.
                         Return (New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK))
                     End If
-                    If rResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK Then Return rResult
                     rResult = Me.DeleteRecordOK(value, True)
                     If rResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK Then Return rResult
                     ' Children are deleted before the row itself. DeleteChildren has nothing to

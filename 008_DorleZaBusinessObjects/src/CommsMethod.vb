@@ -524,6 +524,7 @@ Public Class CommsMethod
             Dim anId As Integer = CType(checkedValues(currentId), Integer)
 
             .ClearFilterParameters()
+            .Id = anId
             If Not RecordExists(filterArgs) Then
               Me.AddNew()
               result = Me.SaveRecord(False)
@@ -536,6 +537,7 @@ Public Class CommsMethod
           For currentId = 0 To unCheckedValues.Length - 1
             Dim anId As Integer = CType(unCheckedValues(currentId), Integer)
             .ClearFilterParameters()
+            .Id = anId
             If RecordExists(filterArgs) Then
               ' EnforceDelete is left True on this instance after the loop, so it affects later
               ' deletes.

@@ -514,6 +514,7 @@ Public Class ContainerType
                     For i As Integer = 0 To checkedValues.Length - 1
                         idList = CInt(checkedValues(i))
                         .ClearFilterParameters() ' Every filter
+                        .Id("=") = idList
                         If RecordExists(filterArgs) = False Then
                             AddNew()
                             saveResult = SaveRecord(False)
@@ -528,6 +529,7 @@ Public Class ContainerType
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         idList = CInt(unCheckedValues(i))
                         .ClearFilterParameters() ' Every filter
+                        .Id("=") = idList
 
                         If RecordExists(filterArgs) = True Then
                             Me.EnforceDelete = True

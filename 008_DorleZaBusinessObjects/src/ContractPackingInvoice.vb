@@ -749,6 +749,7 @@ Public Class ContractPackingInvoice
           'Iterate through all selected values
           For Each item As Integer In checkedValues
             .ClearFilterParameters()
+            .Id = item
 
             'Create new record if record doesn't exist
             If Not Me.RecordExists(filterArgs) Then
@@ -764,6 +765,7 @@ Public Class ContractPackingInvoice
           'Iterate through all de-selected values
           For Each item As Integer In unCheckedValues
             .ClearFilterParameters()
+            .Id = item
 
             'Delete record if it exists
             If Me.RecordExists(filterArgs) Then
@@ -981,14 +983,14 @@ Public Class ContractPackingInvoice
 
         Try
           methResult = OpenRecord(value)
+          If methResult.Result <> IMethodResult.MethodResultStatus.Success Then
+            Return methResult
+          End If
+
           ' A record whose DeletedDate is already before the server date counts as deleted. The
           ' call returns success without touching it unless EnforceDelete is set.
           If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
-          End If
-
-          If methResult.Result <> IMethodResult.MethodResultStatus.Success Then
-            Return methResult
           End If
           methResult = DeleteRecordOK(value, True)
           ' Stops before any child or row delete when the delete is not allowed.
@@ -1023,7 +1025,7 @@ Public Class ContractPackingInvoice
 
         Catch ex As Exception
           If TypeOf ex Is System.Data.SqlClient.SqlException Then
-            If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
               ' Builds a constraint-specific message from the database error text.
               Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If

@@ -628,6 +628,7 @@ Public Class ContractPackingInvoiceLine : Inherits BaseBusinessClass
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim myUnCheckedId As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = myUnCheckedId
                 If RecordExists(myfilterArguments) Then
                     EnforceDelete = True
                     Dim m As IMethodResult = DeleteRecordsByFilterArguments(myfilterArguments, False, True)
@@ -755,7 +756,7 @@ Public Class ContractPackingInvoiceLine : Inherits BaseBusinessClass
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         Dim result As New List(Of IValidateRecordResult)
 
-        If ProductId = 0 Then
+        If ProductId = 0 OrElse ProductId = -1 Then
             result.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Product must be specified."))
         End If
 
@@ -881,7 +882,7 @@ Public Class ContractPackingInvoiceLine : Inherits BaseBusinessClass
         Catch ex As Exception
             ' If the error is of a foreign key constraint type, then return a friendly error messaage.
             If TypeOf ex Is SqlException Then
-                If CType(ex, SqlException).ErrorCode = &H80131904 Then
+                If CType(ex, SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

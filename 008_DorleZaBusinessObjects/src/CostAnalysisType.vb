@@ -479,6 +479,7 @@ Public Class CostAnalysisType
                     For index As Integer = 0 To checkedValues.Length - 1
                         Dim checkedValue As Integer = CInt(checkedValues(index))
                         .ClearFilterParameters()
+                        .Id("=") = checkedValue
                         If Not Me.RecordExists(filterArgs) Then
                             Me.AddNew()
                             Dim saveResult As IMethodResult = Me.SaveRecord(False)
@@ -491,6 +492,7 @@ Public Class CostAnalysisType
                     For index As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedValue As Integer = CInt(unCheckedValues(index))
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedValue
                         If Me.RecordExists(filterArgs) Then
                             ' EnforceDelete stays true on this object after the method
                             ' returns.
@@ -658,7 +660,7 @@ Public Class CostAnalysisType
                     ' Compared with the server's date, not the client clock. A record whose
                     ' DeletedDate is already earlier counts as deleted: success is returned
                     ' with no write, audit or broadcast unless EnforceDelete is set.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+                    If ir.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
                     If ir.Result <> IMethodResult.MethodResultStatus.Successful Then

@@ -843,6 +843,7 @@ Public Class CostType
                     For iLoop As Integer = 0 To checkedValues.Length - 1
                         checkedId = checkedValues(iLoop)
                         .ClearFilterParameters()
+                        .Id() = checkedId
 
                         If Not RecordExists(filterArgs) Then
                             AddNew()
@@ -857,6 +858,7 @@ Public Class CostType
                     For iLoop As Integer = 0 To unCheckedValues.Length - 1
                         uncheckedId = unCheckedValues(iLoop)
                         .ClearFilterParameters()
+                        .Id() = uncheckedId
 
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays set on this instance after the call.

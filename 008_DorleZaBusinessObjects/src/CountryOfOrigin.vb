@@ -563,6 +563,7 @@ Public Class CountryOfOrigin : Inherits BaseBusinessClass
 
                         Dim thisId = CInt(unCheckedValues(idx))
                         .ClearFilterParameters()
+                        .Id("=") = thisId
                         'Are we to delete the linked data
                         If Me.RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
@@ -792,7 +793,7 @@ Public Class CountryOfOrigin : Inherits BaseBusinessClass
                 Catch ex As Exception
                     'Checks for foreign key violations
                     If TypeOf (ex) Is SqlClient.SqlException AndAlso
-                        CType(ex, SqlClient.SqlException).ErrorCode = &H80131904 Then
+                        CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
 

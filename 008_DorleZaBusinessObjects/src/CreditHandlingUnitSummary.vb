@@ -534,8 +534,12 @@ Public Class CreditHandlingUnitSummary
           For i = 0 To checkedValues.Length - 1
             Dim intCheckedId = CInt(checkedValues(i))
             .ClearFilterParameters()
+            .CreditNoteId("=") = theId
+            .HandlingUnitId("=") = intCheckedId
             If Not Me.RecordExists(filterArgs) Then
               AddNew()
+              Me.CreditNoteId = theId
+              Me.HandlingUnitId = intCheckedId
               Dim myResult As IMethodResult = SaveRecord(False)
               If myResult.Result <> IMethodResult.MethodResultStatus.Successful Then
                 Return myResult
@@ -546,6 +550,8 @@ Public Class CreditHandlingUnitSummary
           For i = 0 To unCheckedValues.Length - 1
             Dim intCheckedId = CInt(unCheckedValues(i))
             .ClearFilterParameters()
+            .CreditNoteId("=") = theId
+            .HandlingUnitId("=") = intCheckedId
             If Me.RecordExists(filterArgs) Then
               EnforceDelete = True
               Dim myResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -755,9 +761,9 @@ Public Class CreditHandlingUnitSummary
           Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
         Catch ex As Exception
-          ' Only this ErrorCode is reported through the foreign-key constraint message. Every
+          ' Only this error number is reported through the foreign-key constraint message. Every
           ' other failure gets the generic delete message.
-          If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           Else
             Return New MethodResult("Error Deleting 'Credit Handling Unit Summary' Record: " & ex.Message, ex)

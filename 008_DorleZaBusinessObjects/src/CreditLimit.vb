@@ -566,9 +566,13 @@ Partial Public Class CreditLimit
       For i As Integer = 0 To checkedValues.Length - 1
         Dim myId As Integer = checkedValues(i)
         .ClearFilterParameters()
+        .CustomerId("=") = myParentId
+        .CurrencyId("=") = myId
 
         If RecordExists(filter) = False Then
           Me.AddNew()
+          Me.CustomerId = myParentId
+          Me.CurrencyId = myId
 
           Dim mr As IMethodResult = Me.SaveRecord(False)
           If mr.Result <> IMethodResult.MethodResultStatus.Successful Then
@@ -583,6 +587,8 @@ Partial Public Class CreditLimit
     For i As Integer = 0 To unCheckedValues.Length - 1
       Dim myId As Integer = unCheckedValues(i)
       filter.ClearFilterParameters()
+      filter.CustomerId("=") = myParentId
+      filter.CurrencyId("=") = myId
 
       If RecordExists(filter) Then
         Me.EnforceDelete = True
@@ -702,13 +708,13 @@ Partial Public Class CreditLimit
   Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
     Dim errors As New List(Of IValidateRecordResult)
 
-    ' Zero is treated as no customer chosen.
-    If CustomerId = 0 Then
+    ' Zero or -1, the column default, is treated as no customer chosen.
+    If CustomerId = 0 OrElse CustomerId = -1 Then
       errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Customer must be specified."))
 
     End If
 
-    If CurrencyId = 0 Then
+    If CurrencyId = 0 OrElse CurrencyId = -1 Then
       errors.Add(New ValidateRecordResult(FieldNames.CurrencyId, "Currency must be specified."))
     End If
 

@@ -902,6 +902,7 @@ Partial Public Class CreditNote
 					For index = 0 To unCheckedValues.Length - 1
 						Dim value As Integer = CInt(unCheckedValues(index))
 						.ClearFilterParameters()
+						.Id("=") = value
 						If RecordExists(filterArgs) Then
 							EnforceDelete = True
 							Dim deleteResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -1934,10 +1935,19 @@ Partial Public Class CreditNote
 			FetchCostCalculationData = Data.ExecuteDataTable(mSysArgs, mDbTransaction, cmd)
 		End Using
 
+		For Each otherId In creditNoteIds.Distinct().Skip(1)
+			Dim otherArgs = New CreditNote.FilterArguments
+			otherArgs.Id("=") = otherId
+			Using otherCmd = Data.CreateCommand(mSysArgs.Db, mDbTransaction, otherArgs, sql, Data.CreateWhereFromArrayList(otherArgs), String.Empty, groupBy)
+				FetchCostCalculationData.Merge(Data.ExecuteDataTable(mSysArgs, mDbTransaction, otherCmd))
+			End Using
+		Next
+
 	End Function
 
 	''' <summary>
-	''' Rules that need no database access. Foreign-key IDs are tested against 0 (Nothing).
+	''' Rules that need no database access. OrderId, EntityAddressId and FacilityId of 0 or less (the -1
+	''' default) count as not specified; AppUserId and CreditCurrencyId are tested against 0, as stored rows may hold -1.
 	''' </summary>
 	Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
 
@@ -1958,14 +1968,14 @@ Partial Public Class CreditNote
 		' Entity address and facility are required only for credit type 1, and not when
 		' ForMultiOrder is set.
 		If Not ForMultiOrder And Me.CreditTypeId = 1 Then
-			If Me.EntityAddressId = Nothing Then _
+			If Me.EntityAddressId <= 0 Then _
 			errors.Add(New ValidateRecordResult("EntityAddressId", "Entity Address must be specified."))
 
-			If Me.FacilityId = Nothing Then _
+			If Me.FacilityId <= 0 Then _
 			errors.Add(New ValidateRecordResult("FacilityId", "Facility must be specified."))
 		End If
 
-		If Me.OrderId = Nothing Then _
+		If Me.OrderId <= 0 Then _
 		errors.Add(New ValidateRecordResult("OrderId", "Order must be specified."))
 
 		If Me.CreditCurrencyId = Nothing Then _

@@ -41,8 +41,8 @@ Public Class CreditNoteHelper
                 Return table.AsEnumerable().Where(Function(dr) dr.NzInt("DespatchId") > 0).Select(Function(dr) dr.NzInt("DespatchId")).Distinct.ToList
             End Using
         Catch ex As Exception
-            ' Any failure gives an empty list, the same result as finding no despatches.
-            Return New List(Of Integer)
+            ' Any failure is passed on to the caller, so it is not taken for finding no despatches.
+            Throw
         End Try
     End Function
 

@@ -588,8 +588,12 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                     For s = 0 To checkedValues.Length - 1
                         n = CInt(checkedValues(s))
                         .ClearFilterParameters()
+                        .CreditNoteId("=") = CInt(parentId)
+                        .OrderLineId("=") = n
                         If Not RecordExists(filterArgs) Then
                             Me.AddNew()
+                            Me.CreditNoteId = CInt(parentId)
+                            Me.OrderLineId = n
                             Dim mr As IMethodResult = Me.SaveRecord(False)
                             If mr.Result <> IMethodResult.MethodResultStatus.success Then Return mr
                         End If
@@ -598,6 +602,8 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                     For i = 0 To unCheckedValues.Length - 1
                         n = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .CreditNoteId("=") = CInt(parentId)
+                        .OrderLineId("=") = n
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             Dim mr As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -1254,11 +1260,11 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         Dim errors As New List(Of IValidateRecordResult)
-        ' Only 0 is rejected here.
-        If Me.OrderLineId = 0 Then
+        ' Zero and negative ids, including the -1 default, are rejected here.
+        If Me.OrderLineId <= 0 Then
             errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Order Line must be specified."))
         End If
-        If Me.CreditNoteId = 0 Then
+        If Me.CreditNoteId <= 0 Then
             errors.Add(New ValidateRecordResult(FieldNames.CreditNoteId, "Credit Note must be specified."))
         End If
         ' Quantity is required only when order-line despatching is off. With it on, a zero

@@ -681,8 +681,12 @@ Public Class CreditNoteOperationalCost
                 ' Ensure record exists
                 ' clear out the filterArgs
                 .ClearFilterParameters()
+                .CreditNoteId("=") = parentid1
+                .SundryCostTypeId("=") = avStrr
                 If Not RecordExists(filterArgs) Then
                     AddNew()
+                    CreditNoteId = parentid1
+                    SundryCostTypeId = avStrr
                     ' Save will return via the ValidateRecord() function abovem, ensures record doesn't already exist
                     Dim mrSave As Torvovia.Interfaces.IMethodResult = SaveRecord(False)
                     If mrSave.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Return mrSave
@@ -693,6 +697,8 @@ Public Class CreditNoteOperationalCost
             For j As Integer = 0 To i
                 Dim avStrr As Integer = unCheckedValues(j)
                 .ClearFilterParameters()
+                .CreditNoteId("=") = parentid1
+                .SundryCostTypeId("=") = avStrr
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim mrDel As Torvovia.Interfaces.IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -904,8 +910,8 @@ Public Class CreditNoteOperationalCost
             ' A DeletedDate earlier than the server date counts as already deleted. Unless
             ' EnforceDelete is set, the call then returns Success without touching the database,
             ' auditing or queueing a recalculation.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
             If mr.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Return mr
+            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
 
             ' True is passed, so warnings never stop the delete here whatever ignoreWarnings says;
             ' only an error message does.

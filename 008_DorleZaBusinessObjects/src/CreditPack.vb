@@ -622,8 +622,12 @@ Public Class CreditPack
                     For i As Integer = 0 To checkedValues.Length - 1
                         val = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .PackId = val
+                        .CreditNoteLineId = pid
                         If Not Me.RecordExists(args) Then
                             Me.AddNew()
+                            Me.PackId = val
+                            Me.CreditNoteLineId = pid
                             Dim result As IMethodResult = Me.SaveRecord(False)
                             If result.Result <> IMethodResult.MethodResultStatus.Successful Then
                                 Return result
@@ -635,6 +639,8 @@ Public Class CreditPack
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         val = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .PackId = val
+                        .CreditNoteLineId = pid
                         If Me.RecordExists(args) Then
                             EnforceDelete = True
                             Dim result As IMethodResult = Me.DeleteRecordsByFilterArguments(args, False, True)

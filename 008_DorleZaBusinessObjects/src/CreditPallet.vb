@@ -778,7 +778,7 @@ Implements DorleZa.Interfaces.IBulkTransactionClass
                 End If
                 Try
 
-                    Dim cmd As DbCommand = SaveRecordDbCommandCreate(Me.mDb, mbIsNew)
+                    Using cmd As DbCommand = SaveRecordDbCommandCreate(Me.mDb, mbIsNew)
                     If ExecuteNonQuery(mSysArgs, Me.mDbTransaction, cmd) = 0 Then
                         ' Zero rows affected means the row no longer has the loaded id and
                         ' timestamp, because it was changed or removed elsewhere. ReOpenRequired
@@ -817,6 +817,7 @@ Implements DorleZa.Interfaces.IBulkTransactionClass
 
                     ' success
                     returnMethodResult.Result = IMethodResult.MethodResultStatus.SUCCESS
+                    End Using
                 Catch ex As Exception
                     returnMethodResult = New MethodResult("Error Saving Credit Pallet", ex)
                 End Try
@@ -857,6 +858,8 @@ Implements DorleZa.Interfaces.IBulkTransactionClass
                         Dim intItm As Integer = CType(itm, Integer)
                         ' Skip if this is already a valid record for this ID                    
                         .ClearFilterParameters()
+                        .CreditNoteId = intParentId
+                        .PalletId = intItm
 
                         If Me.RecordExists(args) Then
                             ' This is a valid record so skip this record - do nothing - nothing to insert
@@ -864,6 +867,8 @@ Implements DorleZa.Interfaces.IBulkTransactionClass
                             ' Each item is saved without a broadcast. The first failed save
                             ' returns at once, and saves made earlier in the loop remain.
                             Me.AddNew()
+                            Me.CreditNoteId = intParentId
+                            Me.PalletId = intItm
                             ' Save the record
                             Dim ret As IMethodResult = Me.SaveRecord(False)
                             If Not ret.Result = IMethodResult.MethodResultStatus.SUCCESS Then
@@ -877,6 +882,8 @@ Implements DorleZa.Interfaces.IBulkTransactionClass
                         Dim intItm As Integer = CType(itm, Integer)
 
                         .ClearFilterParameters()
+                        .CreditNoteId = intParentId
+                        .PalletId = intItm
 
                         If Me.RecordExists(args) Then
                             ' Delete this record
@@ -1011,10 +1018,10 @@ Implements DorleZa.Interfaces.IBulkTransactionClass
     ''' <remarks>returns list of fieldnames of the fields which have validation errors</remarks>
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         Dim errors As New List(Of IValidateRecordResult)
-        If Me.CreditNoteId = 0 Then
+        If Me.CreditNoteId = 0 OrElse Me.CreditNoteId = -1 Then
             errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Credit Note must be specified."))
         End If
-        If Me.PalletId = 0 Then
+        If Me.PalletId = 0 OrElse Me.PalletId = -1 Then
             errors.Add(New ValidateRecordResult("PalletId", "Pallet must be specified."))
         End If
         Return errors
@@ -1136,7 +1143,7 @@ Implements DorleZa.Interfaces.IBulkTransactionClass
                     Return New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
 
                 Catch e As Exception
-                    If TypeOf e Is SqlException AndAlso CType(e, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf e Is SqlException AndAlso CType(e, SqlException).Number = 547 Then
                         ' "The Delete statement conflicted with the REFERENCE constraint ...."
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(e.Message), e)
                     End If

@@ -554,8 +554,12 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
 		Dim childId As Integer = checkedValues(index)
 		With filterArgs
 			.ClearFilterParameters()
+			.CreditNoteId("=") = id
+			.PalletTypeId("=") = childId
 			If Not RecordExists(filterArgs) Then
 				Me.AddNew()
+				Me.CreditNoteId = id
+				Me.PalletTypeId = childId
 				Dim reOpenRecord As IMethodResult = Me.SaveRecord(False)
 				If reOpenRecord.Result <> IMethodResult.MethodResultStatus.Success Then
 					Return reOpenRecord
@@ -569,6 +573,8 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
 		Dim childId As Integer = unCheckedValues(index)
 		With filterArgs
 			.ClearFilterParameters()
+			.CreditNoteId("=") = id
+			.PalletTypeId("=") = childId
 			If RecordExists(filterArgs) Then
 				Me.EnforceDelete = True
 				Dim deleteRecord As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -741,7 +747,7 @@ Public Overrides Function DeleteRecord(value As Object, broadCastEvents As Boole
 			mResult = New MethodResult
 			If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mResult.ErrorMessage) Then
 				If broadCastEvents Then
-					Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+					Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 				End If
 				mResult.Result = IMethodResult.MethodResultStatus.Success
 			Else

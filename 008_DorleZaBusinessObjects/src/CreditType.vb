@@ -580,6 +580,7 @@ Partial Public Class CreditType
                 For count = 0 To unCheckedValues.Length - 1
                     Dim recordId As Integer = CInt(unCheckedValues(count))
                     filterArgs.ClearFilterParameters()
+                    filterArgs.Id() = recordId
 
                     If RecordExists(filterArgs) Then
                         EnforceDelete = True
@@ -841,9 +842,9 @@ Partial Public Class CreditType
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' This SqlException error code is reported through the foreign-key
+                    ' This SqlException error number is reported through the foreign-key
                     ' constraint message. Any other exception gets the generic delete message.
-                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Credit Type' Record: " & ex.Message, ex)

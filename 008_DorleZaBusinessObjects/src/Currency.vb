@@ -874,6 +874,8 @@ Public Class Currency
                         '
                         .ClearFilterParameters()
 
+                        .Id = valueId
+
                         If RecordExists(FilterArgs) Then
 
                             EnforceDelete = True
@@ -1097,7 +1099,7 @@ Public Class Currency
 
 
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.ecoDelete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.ecoDelete, value)
                     End If
 
                     result.Result = MethodResultStatus.Success

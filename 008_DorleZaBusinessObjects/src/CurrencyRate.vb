@@ -596,11 +596,14 @@ Imports System.Reflection
                     For i As Int32 = 0 To checkedValues.Length - 1
                         Dim checkedId As Int32 = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .CurrencyId("=") = iParentId
+                        .Id("=") = checkedId
 
                         If Not RecordExists(filterArgs) Then
                             'Call AddNew Method and then add any required parentId and id values
 
                             AddNew()
+                            CurrencyId = iParentId
 
                             Dim result As IMethodResult = SaveRecord(False)
                             If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
@@ -611,6 +614,8 @@ Imports System.Reflection
                     For j As Int32 = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Int32 = CInt(unCheckedValues(j))
                         .ClearFilterParameters()
+                        .CurrencyId("=") = iParentId
+                        .Id("=") = unCheckedId
 
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True        ' We want to delete it! Don't we!
@@ -822,13 +827,13 @@ Imports System.Reflection
                     'Open the original object based on the value being passed in:
                     result = Me.OpenRecord(value)
 
+                    If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
+
                     'Rule 1: If Currency Rate Record has been Deleted and is being processed by EndOfDay, then it Must be deleted
                     '- otherwise skip below
                     If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
-
-                    If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
 
                     ' ignoreWarnings is passed as True here whatever the caller asked, so warnings
                     ' never stop this delete.

@@ -1146,10 +1146,11 @@ Public Class CustomFileFormat
             End With
         End If
 
-        ' Counts files that name this one as their primary, and attaches the error to the
-        ' export source field. FetchListForPrimaryFileComboControl only offers primaries that
-        ' share the child's export source.
-        If PrimaryFileId = -1 Then
+        ' When the export source has changed, counts files that name this one as their
+        ' primary, and attaches the error to the export source field.
+        ' FetchListForPrimaryFileComboControl only offers primaries that share the child's
+        ' export source.
+        If PrimaryFileId = -1 AndAlso mDataRow.HasVersion(DataRowVersion.Original) AndAlso CInt(mDataRow(FieldNames.CustomFileFormatExportSourceId, DataRowVersion.Original)) <> CustomFileFormatExportSourceId Then
             With myFilterArgs
                 .ClearFilterParameters()
                 .PrimaryFileId("=") = CInt(Me.ID)
@@ -1256,7 +1257,7 @@ Public Class CustomFileFormat
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)
@@ -2317,7 +2318,7 @@ Public Class CustomFileFormat
             myResults.Add(New ValidateRecordResult(FieldNames.CustomFileFormatTypeId, "Type must be specified."))
         End If
         If CustomFileFormatTypeId = 2 Then
-            If CustomFileFormatExportSourceId = 0 Then
+            If CustomFileFormatExportSourceId <= 0 Then
                 myResults.Add(New ValidateRecordResult(FieldNames.CustomFileFormatExportSourceId, "Source Data must be specified."))
             End If
             ' The sheet name is required only for a format with no primary file (-1) whose

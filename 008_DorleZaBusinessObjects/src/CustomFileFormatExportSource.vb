@@ -521,6 +521,7 @@ Public Class CustomFileFormatExportSource
 			For i As Integer = 0 To unCheckedValues.Length - 1
 				unCheckedValue = CInt(unCheckedValues(i))
 				.ClearFilterParameters()
+				.Id("=") = unCheckedValue
 				If RecordExists(datCustomFileFormatExportSource) Then
 					Me.EnforceDelete = True
 					Dim rslt As IMethodResult = DeleteRecordsByFilterArguments(datCustomFileFormatExportSource, False, True)
@@ -764,7 +765,7 @@ Public Class CustomFileFormatExportSource
 			If TypeOf ex Is SqlClient.SqlException Then
 				' Only this error code is reported with the foreign key constraint message.
 				' Every other failure gets the generic delete message.
-				If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+				If CType(ex, SqlClient.SqlException).Number = 547 Then
 					Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 				End If
 			End If

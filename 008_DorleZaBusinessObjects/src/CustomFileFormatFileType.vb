@@ -395,6 +395,7 @@ Public Class CustomFileFormatFileType
             For lCount As Integer = 0 To checkedValues.Length - 1
                 Dim lCustomFileFormatFileTypeId As Integer = CType(checkedValues(lCount), Integer)
                 .ClearFilterParameters()
+                .Id("="c) = lCustomFileFormatFileTypeId
 
                 If RecordExists(lFilterArgs) = False Then
                     AddNew()
@@ -405,6 +406,7 @@ Public Class CustomFileFormatFileType
             For lCount As Integer = 0 To unCheckedValues.Length - 1
                 Dim lCustomFileFormatFileTypeId As Integer = CType(unCheckedValues(lCount), Integer)
                 .ClearFilterParameters()
+                .Id("="c) = lCustomFileFormatFileTypeId
 
                 If RecordExists(lFilterArgs) Then
                     EnforceDelete = True
@@ -567,7 +569,7 @@ Public Class CustomFileFormatFileType
             Case ISystemArguments.ClientTypeIndex.Server, ISystemArguments.ClientTypeIndex.Undefined
                 Dim tMethodResult As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, tMethodResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     tMethodResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     tMethodResult.Result = IMethodResult.MethodResultStatus.Error

@@ -429,6 +429,7 @@ As IMethodResult
 					For I As Integer = 0 To unCheckedValues.Length - 1
 						Dim lIntChildId = CInt(unCheckedValues(I))
 						.ClearFilterParameters()
+						.Id("=") = lIntChildId
 						If RecordExists(lFilterArguments) Then
 							EnforceDelete = True
 							Dim lResult As IMethodResult = DeleteRecordsByFilterArguments(lFilterArguments, False, True)
@@ -586,7 +587,7 @@ As IMethodResult
 				Dim lReturnValue As New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord( _
 		Me, value, ignoreWarnings, EnforceDelete, lReturnValue.ErrorMessage) Then
-					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 					lReturnValue.Result = IMethodResult.MethodResultStatus.Ok
 				Else
 					lReturnValue.Result = IMethodResult.MethodResultStatus.DataProviderError
@@ -597,11 +598,11 @@ As IMethodResult
 				Try
 					'Check to see if the user is allowed to delete the record(s)...
 					Dim lReturnResult As IMethodResult = OpenRecord(value)
+					If lReturnResult.Result <> IMethodResult.MethodResultStatus.Ok Then Return lReturnResult
 					' This check uses DeletedDate as loaded by the OpenRecord call above.
 					' Without EnforceDelete, a record whose deleted date is earlier than the
 					' server date is returned as Ok without deleting again.
 					If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Ok)
-					If lReturnResult.Result <> IMethodResult.MethodResultStatus.Ok Then Return lReturnResult
 					lReturnResult = DeleteRecordOK(value, True)
 					If lReturnResult.Result <> IMethodResult.MethodResultStatus.Ok Then Return lReturnResult
 					lReturnResult = DeleteChildren(CInt(value), broadCastEvents, ignoreWarnings)
@@ -619,9 +620,9 @@ As IMethodResult
 					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 					Return New MethodResult(IMethodResult.MethodResultStatus.Ok)
 				Catch ex As Exception
-					' A SqlException with this error code is reported through the foreign key
+					' A SqlException with this error number is reported through the foreign key
 					' constraint message. Any other failure is wrapped with its own message.
-					If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+					If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					Else : Return New MethodResult("Error Deleting 'Custom File Format Import Method' Record: " + ex.Message, ex)
 					End If

@@ -464,6 +464,7 @@ Public Class CustomFileFormatInvoiceType : Inherits BaseBusinessClass
             For i As Integer = 0 To checkedValues.Length - 1
                 checkedId = checkedValues(i)
                 .ClearFilterParameters()
+                .Id("=") = checkedId
                 If RecordExists(filterArgs) = False Then
                     AddNew()
                     Dim result As IMethodResult = SaveRecord(False)
@@ -473,6 +474,7 @@ Public Class CustomFileFormatInvoiceType : Inherits BaseBusinessClass
             For i As Integer = 0 To unCheckedValues.Length - 1
                 checkedId = unCheckedValues(i)
                 .ClearFilterParameters()
+                .Id("=") = checkedId
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -668,10 +670,10 @@ Public Class CustomFileFormatInvoiceType : Inherits BaseBusinessClass
             stepResult = OpenRecord(value)
 
             '== Do not delete a live record; only soft delete it... i.e. set the deleted date to value
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
-                Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
-            ElseIf stepResult.Result <> IMethodResult.MethodResultStatus.Successful Then
+            If stepResult.Result <> IMethodResult.MethodResultStatus.Successful Then
                 Return stepResult
+            ElseIf DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If
 
             ' Warnings are always ignored on this path; only error messages can stop the delete.
@@ -708,8 +710,8 @@ Public Class CustomFileFormatInvoiceType : Inherits BaseBusinessClass
 
         Catch ex As Exception
             If TypeOf (ex) Is SqlClient.SqlException Then
-                '== -2146232060 = 'insert or update on table violates foreign key constraint' error code
-                If DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                '== 547 = 'statement conflicted with a constraint' error number
+                If DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

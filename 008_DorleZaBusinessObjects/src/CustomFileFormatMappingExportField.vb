@@ -815,6 +815,7 @@ Public Class CustomFileFormatMappingExportField
             For loop1 As Integer = 0 To (unCheckedValues.Length - 1)
                 Dim intValue As Integer = unCheckedValues(loop1)
                 .ClearFilterParameters()
+                .Id("=") = intValue
 
                 If Me.RecordExists(args) Then
                     ' Need to enforce this delete to its locked
@@ -1150,7 +1151,7 @@ Public Class CustomFileFormatMappingExportField
             End With
         Catch ex As Exception
             ' Check if match on Foreign Key Constraint
-            If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

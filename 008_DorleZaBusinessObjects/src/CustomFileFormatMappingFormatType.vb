@@ -393,6 +393,7 @@ Public Class CustomFileFormatMappingFormatType
                     For Each value As Object In checkedValues
                         Dim id As Integer = value
                         .ClearFilterParameters()
+                        .Id("=") = id
                         If Not RecordExists(filterArgs) Then
                             AddNew()
                             'Save Child Record Changes
@@ -405,6 +406,7 @@ Public Class CustomFileFormatMappingFormatType
                     For Each value As Object In unCheckedValues
                         Dim id As Integer = value
                         .ClearFilterParameters()
+                        .Id("=") = id
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim result As Torvovia.Interfaces.IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -593,7 +595,7 @@ Public Class CustomFileFormatMappingFormatType
             Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK)
         Catch ex As Exception
             If TypeOf ex Is SqlClient.SqlException Then
-                If DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                     Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -436,6 +436,7 @@ Public Class CustomFileFormatMappingGroupType
                     For i = 0 To unCheckedValues.Length - 1
                         itemId = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = itemId
                         If RecordExists(f) Then
                             EnforceDelete = True 'permanently deletes the existing record, so it can be re-added.
                             result = DeleteRecordsByFilterArguments(f, False, True)

@@ -461,6 +461,7 @@ Public Class CustomFileFormatMappingSortType : Inherits BaseBusinessClass
                     Dim itemId = CInt(unCheckedValues(i))
                     With filterArguments
                         .ClearFilterParameters()
+                        .Id = itemId
 
                     End With
 

@@ -394,6 +394,7 @@ Public Class CustomFileFormatSecondaryExportSource
           For x As Integer = 0 To unCheckedValues.Length - 1
             Dim intCustomFileFormatsEquipmentId As Integer = CInt(unCheckedValues(x))
             .ClearFilterParameters()
+            .Id = intCustomFileFormatsEquipmentId
             If RecordExists(filterArgs) Then
               EnforceDelete = True
               Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -508,7 +509,7 @@ Public Class CustomFileFormatSecondaryExportSource
         Case ISystemArguments.ClientTypeIndex.Server, ISystemArguments.ClientTypeIndex.Client
           Dim res As New MethodResult
           If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, res.ErrorMessage) Then
-            If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Remove, Me.ID)
+            If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Remove, value)
             res.Result = IMethodResult.MethodResultStatus.Success
           Else
             res.Result = IMethodResult.MethodResultStatus.BusinessError
@@ -555,7 +556,7 @@ Public Class CustomFileFormatSecondaryExportSource
               result = New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
           Catch ex As Exception
-            If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
               Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
               result = New MethodResult("Error Deleting 'Custom File Format Secondary Export Source' Record: " & ex.Message, ex)

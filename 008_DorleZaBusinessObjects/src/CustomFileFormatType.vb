@@ -579,6 +579,7 @@ Public Class CustomFileFormatType
                     For j As Integer = 0 To checkedValues.Length - 1
                         Dim value As Integer = CInt(checkedValues(j))
                         .ClearFilterParameters()
+                        .Id("=") = value
                         If RecordExists(filterArgs) Then
                             ' Already assigned
                         Else
@@ -595,6 +596,7 @@ Public Class CustomFileFormatType
                     For j As Integer = 0 To unCheckedValues.Length - 1
                         Dim value As Integer = CInt(unCheckedValues(j))
                         .ClearFilterParameters()
+                        .Id("=") = value
                         If RecordExists(filterArgs) Then
                             ' Remove if exists
                             Me.EnforceDelete = True
@@ -772,9 +774,8 @@ Public Class CustomFileFormatType
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mymethodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        ' On the remote path subscribers receive this object's ID; the direct path
-                        ' broadcasts value.
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)     ' Broadcast the delete to subscribers
+                        ' On the remote path subscribers receive value, as on the direct path.
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)     ' Broadcast the delete to subscribers
                     End If
 
                     mymethodResult.Result = IMethodResult.MethodResultStatus.Success
@@ -840,9 +841,9 @@ Public Class CustomFileFormatType
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch sqlex As SqlException
-                    ' When ErrorCode equals this value, CreateForeignKeyConstraintErrorMessage
+                    ' When Number is the constraint conflict error, CreateForeignKeyConstraintErrorMessage
                     ' rewrites the message. Any other SqlException carries its raw message.
-                    If sqlex.ErrorCode = -2146232060 Then
+                    If sqlex.Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(sqlex.Message), sqlex)
                     End If
 

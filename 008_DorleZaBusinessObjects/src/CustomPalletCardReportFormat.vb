@@ -638,6 +638,7 @@ Public Class CustomPalletCardReportFormat
             Next
             For Each unCheckedValue As Integer In unCheckedValues
                 .ClearFilterParameters()
+                .Id = unCheckedValue
                 If RecordExists(arguments) Then
 
                     ' EnforceDelete stays True on this instance after the loop, so later
@@ -884,7 +885,7 @@ Public Class CustomPalletCardReportFormat
 
         Catch ex As Exception
 
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New Torvovia.Core.MethodResult("Error Deleting 'Custom Pallet Card Report Format' Record: " & ex.Message, ex)

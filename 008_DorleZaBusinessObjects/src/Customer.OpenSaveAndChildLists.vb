@@ -217,6 +217,7 @@ Partial Public Class Customer
                     For intCntB = 0 To unCheckedValues.Length - 1
                         Dim value As Integer = CInt(unCheckedValues(intCntB))
                         .ClearFilterParameters()
+                        .Id("=") = value
                         If RecordExists(CType(filterArgs, IFilterArguments)) Then
                             ' Set before each delete so the delete is carried out through
                             ' DeleteRecordsByFilterArguments.

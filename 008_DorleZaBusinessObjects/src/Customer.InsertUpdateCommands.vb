@@ -341,11 +341,11 @@ Partial Public Class Customer
         Try
 
             Dim oResult as IMethodResult = OpenRecord (value)
+            If oResult.result <> IMethodResult.MethodResultStatus.Successful Then Return oResult 
             ' The comparison uses the server date read through the current transaction, so the
             ' client clock plays no part. A record already soft-deleted is reported as successful
             ' unless EnforceDelete is set.
             If DeletedDate < mSysArgs.GetServerDate (mDbTransaction) And EnforceDelete = False Then Return New MethodResult (Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful) 'If the record has previously been deleted then do nothing and return successful.
-            If oResult.result <> IMethodResult.MethodResultStatus.Successful Then Return oResult 
             ' Delete checks run before any children are removed, so a refusal leaves the data
             ' unchanged.
             oResult = DeleteRecordOK (value, True)
@@ -374,9 +374,9 @@ Partial Public Class Customer
 
 
         Catch ex as SqlException
-            ' A SqlException with this ErrorCode is reported through the foreign-key constraint
+            ' A SqlException with this error number is reported through the foreign-key constraint
             ' message. Any other SqlException gets the generic text.
-            If ex.ErrorCode = -2146232060 Then
+            If ex.Number = 547 Then
                 Return New MethodResult (CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 
             End If

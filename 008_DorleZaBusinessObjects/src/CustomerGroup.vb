@@ -360,13 +360,18 @@ Public Class CustomerGroup
     Public SkipDbUniquesness As Boolean
 
     Private _custgPcfs As DataTable
+    Private _custgPcfsId As Integer
 
     Private ReadOnly Property CustomerGroupPalletCardFormats As DataTable
         Get
-            ' The pallet card formats are loaded once per instance, and only once the record
+            ' The pallet card formats are loaded once per group id, and only once the record
             ' has an id above zero. The time of first access is the deleted-date argument.
             ' Later changes to the group's formats are not seen by this instance, and a new
             ' record leaves it Nothing.
+            If _custgPcfsId <> CInt(Me.ID) Then
+                _custgPcfs = Nothing
+                _custgPcfsId = CInt(Me.ID)
+            End If
             If _custgPcfs Is Nothing AndAlso CInt(Me.ID) > 0 Then
                 _custgPcfs = (New CustomerGroupPalletCardFormat(mSysArgs)).ListAsDataTableByCustomerGroupId(ID, Date.Now)
             End If
@@ -1089,6 +1094,7 @@ Public Class CustomerGroup
                 Dim valueId As Integer = CType(unCheckedValues(i), Integer)
                 ' objects which are unchecked
                 .ClearFilterParameters()
+                .Id("=") = valueId
                 If Me.RecordExists(filterArgs) Then
                     Me.EnforceDelete = True
                     Dim deleteRecordResult As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -1322,10 +1328,10 @@ Public Class CustomerGroup
             End If
             Return (New MethodResult(IMethodResult.MethodResultStatus.Success))
         Catch ex As Exception
-            ' SqlExceptions with this error code get their text from
+            ' SqlExceptions with error number 547 (constraint conflict) get their text from
             ' CoreApplication.CreateForeignKeyConstraintErrorMessage. Every other failure
             ' returns the raw message after "Error Deleting 'Customer Group' Record: ".
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return (New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex))
             Else
                 Return (New MethodResult("Error Deleting 'Customer Group' Record: " + ex.Message, ex))

@@ -593,8 +593,8 @@ Public Class CustomerGroupDateConfiguration
    End Sub
 	Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
 		Dim errors As New List(Of IValidateRecordResult)
-      If Me.CustomerGroupId = 0 Then errors.Add(New ValidateRecordResult([DISPLAY_FIELDNAME], "Customer Group must be specified."))
-      If Me.ProduceId = 0 Then errors.Add(New ValidateRecordResult(FieldNames.ProduceId, "Produce must be specified."))
+      If Me.CustomerGroupId = 0 OrElse Me.CustomerGroupId = -1 Then errors.Add(New ValidateRecordResult([DISPLAY_FIELDNAME], "Customer Group must be specified."))
+      If Me.ProduceId = 0 OrElse Me.ProduceId = -1 Then errors.Add(New ValidateRecordResult(FieldNames.ProduceId, "Produce must be specified."))
       If Me.DateTypeId = 0 Then errors.Add(New ValidateRecordResult(FieldNames.DateTypeId, "Date Type must be specified."))
       If Me.NumberOfDays = 0 Then errors.Add(New ValidateRecordResult(FieldNames.NumberOfDays, "Number Of Days must be specified."))
       Return errors
@@ -688,7 +688,7 @@ Public Class CustomerGroupDateConfiguration
             Catch excp As Exception
                ' Errors with this code get the foreign-key message. Every other failure gets the
                ' generic delete message.
-               If TypeOf excp Is SqlClient.SqlException AndAlso DirectCast(excp, SqlClient.SqlException).ErrorCode = -2146232060 Then
+               If TypeOf excp Is SqlClient.SqlException AndAlso DirectCast(excp, SqlClient.SqlException).Number = 547 Then
                   Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(excp.Message), excp)
                Else
                   Return New MethodResult("Error Deleting 'Customer Group Date Configuration' Record: " & excp.Message, excp)

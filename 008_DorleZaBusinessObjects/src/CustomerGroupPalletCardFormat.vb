@@ -655,8 +655,12 @@ Public Class CustomerGroupPalletCardFormat
                     For i = 0 To checkedValues.Length - 1
                         childId = checkedValues(i)
                         .ClearFilterParameters()
+                        .CustomerGroupId = parentIdint
+                        .PalletCardFormatId = childId
                         If Not RecordExists(fArgs) Then
                             AddNew()
+                            CustomerGroupId = parentIdint
+                            PalletCardFormatId = childId
                             mr = SaveRecord(False)
                             If mr.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
                                 Return mr
@@ -668,6 +672,8 @@ Public Class CustomerGroupPalletCardFormat
                     For i = 0 To unCheckedValues.Length - 1
                         childId = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .CustomerGroupId = parentIdint
+                        .PalletCardFormatId = childId
                         If RecordExists(fArgs) Then
                             EnforceDelete = True
                             mr = DeleteRecordsByFilterArguments(fArgs, False, True)
@@ -791,20 +797,20 @@ Public Class CustomerGroupPalletCardFormat
     '     /// 
     Public Overrides Function ValidateRecord() As System.Collections.Generic.List(Of Torvovia.Interfaces.IValidateRecordResult)
         ' Each check adds an error rather than returning, so all missing fields are reported
-        ' together. A value of 0 counts as "not entered".
+        ' together. A value of 0 counts as "not entered", and so does -1 for the three ids.
         Dim errors As New System.Collections.Generic.List(Of Torvovia.Interfaces.IValidateRecordResult)
         'UKFVN-171 A: Customer Group required validation.
-        If Me.CustomerGroupId = 0 Then
+        If Me.CustomerGroupId <= 0 Then
             errors.Add(New Torvovia.Core.ValidateRecordResult(CustomerGroupPalletCardFormat.DISPLAY_FIELDNAME, "Customer Group must be specified."))
         End If
 
         'UKFVN-171 A: Pallet Card Format required validation.
-        If Me.PalletCardFormatId = 0 Then
+        If Me.PalletCardFormatId <= 0 Then
             errors.Add(New Torvovia.Core.ValidateRecordResult(CustomerGroupPalletCardFormat.FieldNames.PalletCardFormatId, "Pallet Card Format must be specified."))
         End If
 
         'UKFVN-171 A: Pallet Card Type required validation.
-        If Me.PalletCardTypeId = 0 Then
+        If Me.PalletCardTypeId <= 0 Then
             errors.Add(New Torvovia.Core.ValidateRecordResult(CustomerGroupPalletCardFormat.FieldNames.PalletCardTypeId, "Pallet Card Type must be specified."))
         End If
 
@@ -925,9 +931,9 @@ Public Class CustomerGroupPalletCardFormat
                     End If
                     Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
                 Catch err As System.Exception
-                    ' A SqlException with this error code is given the foreign key constraint
+                    ' A SqlException with this error number is given the foreign key constraint
                     ' message. Any other exception gets the generic message with err.Message.
-                    If TypeOf err Is System.Data.SqlClient.SqlException AndAlso CType(err, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf err Is System.Data.SqlClient.SqlException AndAlso CType(err, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(err.Message), err)
                     End If
                     Return New Torvovia.Core.MethodResult("Error Deleting 'Customer Group Pallet Card Format' Record: " & err.Message, err)

@@ -685,6 +685,7 @@ Public Class CustomerGroupProductDefinition
         Return methodResult
       Case Else   '## ClientTypeIndex.Desktop
         Dim parentKey As Integer = CInt(parentId)
+        Dim parentIsProduct As Boolean = (parentObjectTypeName Like "*" & GetType(Product).Name)
         Dim filterArgs As New CustomerGroupProductDefinition.FilterArguments
 
         With filterArgs
@@ -692,8 +693,12 @@ Public Class CustomerGroupProductDefinition
             'add records
             Dim keyValue As Integer = CInt(checkedValues(intCount))
             .ClearFilterParameters()
+            .ProductId("=") = If(parentIsProduct, parentKey, keyValue)
+            .CustomerGroupId("=") = If(parentIsProduct, keyValue, parentKey)
             If Me.RecordExists(filterArgs) = False Then
               Me.AddNew()
+              Me.ProductId = If(parentIsProduct, parentKey, keyValue)
+              Me.CustomerGroupId = If(parentIsProduct, keyValue, parentKey)
               Dim methodResult As Torvovia.Interfaces.IMethodResult = Me.SaveRecord(False)
               If methodResult.Result <> MethodResultStatus.OK Then
                 Return methodResult
@@ -703,6 +708,8 @@ Public Class CustomerGroupProductDefinition
           For intCount As Integer = 0 To unCheckedValues.Length - 1
             Dim keyvalue = CInt(unCheckedValues(intCount))
             .ClearFilterParameters()
+            .ProductId("=") = If(parentIsProduct, parentKey, keyvalue)
+            .CustomerGroupId("=") = If(parentIsProduct, keyvalue, parentKey)
             If Me.RecordExists(filterArgs) Then
               Me.EnforceDelete = True
               Dim methodResult As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -828,15 +835,15 @@ Public Class CustomerGroupProductDefinition
   End Sub
 
   Public Overrides Function ValidateRecord() As System.Collections.Generic.List(Of IValidateRecordResult)
-    ' Only an Id of exactly 0 counts as missing here.
+    ' An Id of 0 or below (such as the -1 column default) counts as missing here.
     Dim errors As New List(Of IValidateRecordResult)
 
     '## Validation checks
-    If ProductId = 0 Then
+    If ProductId <= 0 Then
       errors.Add(New ValidateRecordResult("ProductId", "Product must be specified."))
     End If
 
-    If CustomerGroupId = 0 Then
+    If CustomerGroupId <= 0 Then
       errors.Add(New ValidateRecordResult("CustomerGroupId", "Customer Group must be specified."))
     End If
 

@@ -505,9 +505,13 @@ Public Class CustomerMobileProduct
                     For i = 0 To checkedValues.Length - 1
                         Dim intIdx As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .CustomerId("=") = intId
+                        .ProductId("=") = intIdx
 
                         If Not RecordExists(objFilterArgs) Then
                             AddNew()
+                            Me.CustomerId = intId
+                            Me.ProductId = intIdx
                             Dim r As IMethodResult = SaveRecord(False)
                             If r.Result <> MethodResultStatus.Success Then
                                 Return r
@@ -518,6 +522,8 @@ Public Class CustomerMobileProduct
                     For i = 0 To unCheckedValues.Length - 1
                         Dim intIdx As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .CustomerId("=") = intId
+                        .ProductId("=") = intIdx
 
                         If RecordExists(objFilterArgs) Then
                             EnforceDelete = True
@@ -632,11 +638,11 @@ Public Class CustomerMobileProduct
 
         Dim colValidationResults As New List(Of IValidateRecordResult)
 
-        If CustomerId = 0 Then
+        If CustomerId <= 0 Then
             colValidationResults.Add(New ValidateRecordResult(FieldNames.CustomerId, "Customer must be specified."))
         End If
 
-        If ProductId = 0 Then
+        If ProductId <= 0 Then
             colValidationResults.Add(New ValidateRecordResult(FieldNames.ProductId, "Product must be specified."))
         End If
 

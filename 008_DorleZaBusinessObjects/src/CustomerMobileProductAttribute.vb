@@ -1006,9 +1006,12 @@ Public Class CustomerMobileProductAttribute
             Dim iValue As Integer = CInt(checkedValues(i))
 
             .ClearFilterParameters()
+            .CustomerId("=") = iParentId
+            .Id("=") = iValue
 
             If Not RecordExists(filterArgs) Then
               AddNew()
+              CustomerId = iParentId
               result = SaveRecord(False)
               If result.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK Then Return result
             End If
@@ -1017,6 +1020,8 @@ Public Class CustomerMobileProductAttribute
           For i As Integer = 0 To unCheckedValues.Length - 1
             Dim iValue As Integer = CInt(unCheckedValues(i))
             .ClearFilterParameters()
+            .CustomerId("=") = iParentId
+            .Id("=") = iValue
 
             If RecordExists(filterArgs) Then
 

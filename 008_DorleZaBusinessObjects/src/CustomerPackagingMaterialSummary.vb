@@ -642,6 +642,8 @@ Public Class CustomerPackagingMaterialSummary
                     For i = 0 To checkedValues.Length - 1
                         Dim thisValue As Integer = CType(checkedValues(i), Integer)
                         .ClearFilterParameters()
+                        .CustomerId("=") = thisParentId
+                        .PackagingMaterialId("=") = thisValue
                         If RecordExists(filterArgs) Then
                             ' Record already exists.
 
@@ -649,6 +651,8 @@ Public Class CustomerPackagingMaterialSummary
 
                             ' Save Checked Entry  - Insert it.
                             AddNew()
+                            Me.CustomerId = thisParentId
+                            Me.PackagingMaterialId = thisValue
                             ' As this is being done from another class and no broadcast is required of all the changes
                             ' (ie as all the changes will be broad cast by the control) pass the broadCastEvents = false
                             Dim result As IMethodResult = SaveRecord(False)
@@ -664,6 +668,8 @@ Public Class CustomerPackagingMaterialSummary
 
                         Dim thisValue As Integer = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .CustomerId("=") = thisParentId
+                        .PackagingMaterialId("=") = thisValue
 
                         If RecordExists(filterArgs) Then
                             ' Delete Unchecked Entry

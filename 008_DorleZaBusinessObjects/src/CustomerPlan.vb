@@ -364,8 +364,8 @@ Public Class CustomerPlan
 	Public ReadOnly Property CustomerPlanLines() As List(Of CustomerPlanLine)
 		Get
 			Dim obj As New CustomerPlanLine(mSysArgs, mDbTransaction)
-			' The record's CreatedDateTime is passed as the date argument of the plan-line lookup.
-			Return obj.ListAsCustomerPlanLinesByCustomerPlanId(CInt(Me.ID), Me.CreatedDateTime)
+			' The server's current date is passed as the date argument of the plan-line lookup.
+			Return obj.ListAsCustomerPlanLinesByCustomerPlanId(CInt(Me.ID), mSysArgs.GetServerDate(mDbTransaction))
 		End Get
 	End Property
 
@@ -579,6 +579,7 @@ Public Class CustomerPlan
                     For intCount As Integer = 0 To unCheckedValues.Length - 1
                         iDelId = CInt(unCheckedValues(intCount))
                         .ClearFilterParameters()
+                        .Id("=") = iDelId
                         If Not Me.RecordExists(filterArgs:=filterArgs) Then Continue For
                         ' EnforceDelete stays set on this object after the loop, so later deletes
                         ' through this instance are also forced.
@@ -746,8 +747,8 @@ Public Class CustomerPlan
         If Me.EndDate = Constants.EmptyDateValue Then
             valList.Add(New ValidateRecordResult(FieldNames.EndDate, "End Date must be specified."))
         End If
-        ' As above, a SeasonId of 0 counts as missing.
-        If Me.SeasonId = Nothing Then
+        ' As above, a SeasonId of 0 counts as missing, as does the column default of -1.
+        If Me.SeasonId = Nothing OrElse Me.SeasonId = -1 Then
             valList.Add(New ValidateRecordResult(FieldNames.SeasonId, "Season must be specified."))
         End If
         ' A start and end on the same day is rejected. New rows pass by default, because EndDate
@@ -858,11 +859,11 @@ Public Class CustomerPlan
                     End If
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As System.Exception
-                    ' SQL errors with this code are turned into a foreign-key constraint message.
+                    ' SQL errors with this number are turned into a foreign-key constraint message.
                     ' Any other exception gets the generic delete message.
                     If TypeOf (ex) Is System.Data.SqlClient.SqlException Then
                         With CType(ex, SqlClient.SqlException)
-                            If .ErrorCode = -2146232060 Then
+                            If .Number = 547 Then
                                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                             End If
                         End With

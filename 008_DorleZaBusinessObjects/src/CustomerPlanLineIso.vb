@@ -507,6 +507,7 @@ Public Class CustomerPlanLineIso
                     For ix = 0 To unCheckedValues.Length - 1
                         ct = CType(unCheckedValues(ix), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = ct
                         If Me.RecordExists(ft) Then
                             '* Delete Record
                             EnforceDelete = True
@@ -696,14 +697,14 @@ Public Class CustomerPlanLineIso
                 Dim mr As IMethodResult
                 Try
                     mr = Me.OpenRecord(value)
+                    If mr.Result <> IMethodResult.MethodResultStatus.Success Then
+                        Return mr
+                    End If
                     ' A record whose DeletedDate is earlier than the server date is treated as
                     ' already deleted and reported as Success, unless EnforceDelete is set.
                     ' The server clock is read through the current transaction.
                     If Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
-                    End If
-                    If mr.Result <> IMethodResult.MethodResultStatus.Success Then
-                        Return mr
                     End If
 
                     '* Check if delete ok

@@ -438,6 +438,7 @@ Public Class CustomerPlanType
                     For i = 0 To unCheckedValues.Length - 1 'Delete unused records
                         Dim ChildOffsetId = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = ChildOffsetId
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim mr = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -591,7 +592,7 @@ Public Class CustomerPlanType
 
                 mr = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete_soft, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete_soft, value)
                     mr.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     mr.Result = IMethodResult.MethodResultStatus.[Error]
@@ -635,7 +636,7 @@ Public Class CustomerPlanType
         Catch ex As Exception
 
 
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex) 'Note: Special error handling for foreign key constraints.
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex) 'Note: Special error handling for foreign key constraints.
             Return New MethodResult("Error Deleting 'Customer Plan Type' Record: " + ex.Message, ex)
 
         End Try

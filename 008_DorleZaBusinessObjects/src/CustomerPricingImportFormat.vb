@@ -584,6 +584,7 @@ Public Class CustomerPricingImportFormat
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim ChildId As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = ChildId
                         If Not RecordExists(myfilterArgs) Then
                             Me.AddNew()
                             Dim result As IMethodResult = SaveRecord(False)
@@ -596,6 +597,7 @@ Public Class CustomerPricingImportFormat
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim ChildId = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = ChildId
                         If Me.RecordExists(myfilterArgs) = True Then
                             EnforceDelete = True
                             Dim result As IMethodResult = DeleteRecordsByFilterArguments(myfilterArgs, False, True)
@@ -772,13 +774,13 @@ Public Class CustomerPricingImportFormat
             Case Else
                 Try
                     result = OpenRecord(value)
+                    If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
                     ' A DeletedDate earlier than the server date counts as already deleted,
                     ' and Success is returned without deleting again, unless EnforceDelete is
                     ' set.
                     If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
-                    If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
 
                     ' Called with ignoreWarnings True, so only errors, not warnings, can stop
                     ' the delete here.
@@ -806,10 +808,10 @@ Public Class CustomerPricingImportFormat
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is reported through the shared
+                    ' A SqlException with this error number is reported through the shared
                     ' foreign key constraint message. Any other exception gets a generic
                     ' message naming this class.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

@@ -281,7 +281,7 @@ Public Class CustomerPricingPeriod
             ' Each access runs a new query and nothing is cached, so keep the result in a local
             ' when iterating.
             Dim productPricing As New CustomerProductPricing(mSysArgs, mDbTransaction)
-            Return productPricing.ListAsCustomerProductPricingsByCustomerPricingPeriodId(ID, CreatedDateTime)
+            Return productPricing.ListAsCustomerProductPricingsByCustomerPricingPeriodId(ID, Date.Now)
         End Get
     End Property
 
@@ -466,6 +466,7 @@ Public Class CustomerPricingPeriod
             For iLp As Integer = 0 To unCheckedValues.Length - 1
                 Dim unCheckedValue As Integer = CInt(unCheckedValues(iLp))
                 .ClearFilterParameters()
+                .Id("=") = unCheckedValue
 
                 If Me.RecordExists(filterArgs) Then
                     Me.EnforceDelete = True

@@ -582,6 +582,7 @@ Public Class CustomerProductPricing
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim Id As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id = Id
                 If Me.RecordExists(filterArgs) Then
                     ' EnforceDelete stays True on this object after the call returns, so it also
                     ' applies to later deletes made through the same instance.
@@ -705,12 +706,12 @@ Public Class CustomerProductPricing
         ' ----------------------------------------------------------------------------
         Dim errors As New List(Of IValidateRecordResult)
 
-        ' Only the value 0 counts as unspecified in these checks.
-        If CustomerId = 0 Then errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Customer must be specified."))
+        ' Zero, and the -1 new-row default, count as unspecified in these checks.
+        If CustomerId <= 0 Then errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Customer must be specified."))
 
-        If ProductId = 0 Then errors.Add(New ValidateRecordResult("ProductId", "Product must be specified."))
+        If ProductId <= 0 Then errors.Add(New ValidateRecordResult("ProductId", "Product must be specified."))
 
-        If CurrencyId = 0 Then errors.Add(New ValidateRecordResult("CurrencyId", "Currency must be specified."))
+        If CurrencyId <= 0 Then errors.Add(New ValidateRecordResult("CurrencyId", "Currency must be specified."))
 
         ' A price of zero cannot be saved. Negative prices pass this check.
         If Price = 0 Then errors.Add(New ValidateRecordResult("Price", "Price must be specified."))
@@ -800,7 +801,7 @@ Public Class CustomerProductPricing
             If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
 
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
-        Catch ex As SqlClient.SqlException When ex.ErrorCode = -2146232060
+        Catch ex As SqlClient.SqlException When ex.Number = 547
             Dim mymsg As String = CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message)
             Return New MethodResult(mymsg, ex)
         Catch ex As Exception

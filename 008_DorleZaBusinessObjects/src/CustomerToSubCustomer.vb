@@ -530,7 +530,7 @@ Public Class CustomerToSubCustomer
 
         'pre save actions here
         Try
-            Dim myDbCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
+            Using myDbCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
             ' A zero count means the UPDATE matched no row. ReOpenRequired asks the caller to
             ' reload before trying again, and no ID, timestamp, audit or broadcast is applied.
             If ExecuteNonQuery(mSysArgs, mDbTransaction, myDbCommand) = 0 Then
@@ -568,6 +568,7 @@ Public Class CustomerToSubCustomer
             'post save actions here
 
             result.Result = IMethodResult.MethodResultStatus.Successful
+            End Using
         Catch ex As Exception
             ' The database write may already have happened when a later step throws. In that case
             ' mbIsNew, OldId and the row's change state keep their pre-save values.
@@ -605,6 +606,7 @@ Public Class CustomerToSubCustomer
             For idx As Integer = 0 To unCheckedValues.Length - 1
                 Dim chkId As Integer = CInt(unCheckedValues(idx))
                 .ClearFilterParameters()
+                .Id("=") = chkId
                 If RecordExists(filterArgs) = True Then    'need to delete existing record
                     EnforceDelete = True
                     Dim resultB As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -734,8 +736,8 @@ Public Class CustomerToSubCustomer
         ' emptiness only; lengths of 20 and 50 are not enforced here.
         If String.IsNullOrEmpty(SubCustomerCode) Then Results.Add(New ValidateRecordResult(FieldNames.SubCustomerCode, "Sub Customer Code must be specified."))
         If String.IsNullOrEmpty(SubCustomerDescription) Then Results.Add(New ValidateRecordResult(FieldNames.SubCustomerDescription, "Sub Customer Description must be specified."))
-        ' Only 0 is treated as missing here.
-        If CustomerId = 0 Then Results.Add(New ValidateRecordResult(FieldNames.CustomerId, "Customer must be specified."))
+        ' Both 0 and the -1 column default are treated as missing here.
+        If CustomerId = 0 OrElse CustomerId = -1 Then Results.Add(New ValidateRecordResult(FieldNames.CustomerId, "Customer must be specified."))
 
         Return Results
     End Function
@@ -849,9 +851,9 @@ Public Class CustomerToSubCustomer
         Catch ex As Exception
 
             If TypeOf ex Is SqlException Then
-                ' Only this SqlException error code is reported as a foreign-key conflict. Any
+                ' Only this SqlException error number is reported as a foreign-key conflict. Any
                 ' other exception gets the generic message with its text appended.
-                If (CType(ex, SqlException)).ErrorCode = -2146232060 Then
+                If (CType(ex, SqlException)).Number = 547 Then
                     result = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Return result
                 End If

@@ -386,7 +386,7 @@ Public Class FieldNames
     ''' <summary>
     ''' Lists the same columns in the same order as ToArray.
     ''' </summary>
-    Public Const OpenRecordSelect As String = "SELECT  ReworkRunId, Rework Run, Start Date Time, End Date Time, Batch, ReworkRunPackId, Pack, Product, Rework Result, ReworkResultId, PackId, Completed, Pallet, CustomerGroupId, CreatedDateTime FROM dbo.vw_ReworkRunInfoComplete"
+    Public Const OpenRecordSelect As String = "SELECT  ReworkRunId, [Rework Run], [Start Date Time], [End Date Time], Batch, ReworkRunPackId, Pack, Product, [Rework Result], ReworkResultId, PackId, Completed, Pallet, CustomerGroupId, CreatedDateTime FROM dbo.vw_ReworkRunInfoComplete"
 
     Public Shared Function ToArray() As String()
         Return {

@@ -184,7 +184,7 @@ Public Class DALVATROPackLabelDefinition
 
             ' In a .NET custom format "/" is the current culture's date separator, so DateToCode
             ' only finds the month when the culture writes "/".
-            .Add(Tags.PICKCODE, DALVATROPackLabelDefinition.DateToCode(args.Cache.FirstPickDate.ToString("dd/MM/yy")))
+            .Add(Tags.PICKCODE, If(args.Cache.FirstPickDate = Torvovia.Interfaces.Constants.EmptyDateValue, "", DALVATROPackLabelDefinition.DateToCode(args.Cache.FirstPickDate.ToString("dd/MM/yy"))))
 
             .Add(Tags.ITEMCODE, args.Cache.MaterialItemCode)
 

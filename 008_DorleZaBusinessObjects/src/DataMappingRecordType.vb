@@ -362,6 +362,7 @@ Public Class DataMappingRecordType : Inherits BaseBusinessClass
                For i As Integer = 0 To unCheckedValues.Length - 1
                   Dim recChildIdRevoke As Integer = CType(unCheckedValues(i), Integer)
                   .ClearFilterParameters()
+                  .Id() = recChildIdRevoke
                   If RecordExists(args) Then
                      EnforceDelete = True
                      Dim m As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)
@@ -480,7 +481,7 @@ Public Class DataMappingRecordType : Inherits BaseBusinessClass
          Case ISystemArguments.ClientTypeIndex.WinClient, ISystemArguments.ClientTypeIndex.WinApplicationServer
             wsResult = New MethodResult()
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, wsResult.ErrorMessage) Then
-               If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Removed, ID)
+               If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Removed, value)
                wsResult.Result = IMethodResult.MethodResultStatus.Success
             Else
                wsResult.Result = IMethodResult.MethodResultStatus.DataError
@@ -523,7 +524,7 @@ Public Class DataMappingRecordType : Inherits BaseBusinessClass
             Catch exp As Exception
                If TypeOf exp Is System.Data.SqlClient.SqlException Then
                   Dim sqlExp As System.Data.SqlClient.SqlException = CType(exp, System.Data.SqlClient.SqlException)
-                  If sqlExp.ErrorCode = -2146232060 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(exp.Message), exp)
+                  If sqlExp.Number = 547 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(exp.Message), exp)
                End If
                wsResult = New MethodResult("Error Deleting 'Data Mapping Record Type' Record: " & exp.Message, exp)
             End Try

@@ -466,6 +466,7 @@ Public Class DateType
                     For i = 0 To unCheckedValues.Length - 1
                         val = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = val
                         If RecordExists(filterArgs) = True Then
                             ' EnforceDelete stays True on this object after the loop.
                             EnforceDelete = True

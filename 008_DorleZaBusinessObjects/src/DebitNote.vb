@@ -748,6 +748,7 @@ Partial Public Class DebitNote
                     'Delete any unselected records.
                     For Each childId In unCheckedValues
                         .ClearFilterParameters()
+                        .Id() = childId
                         If RecordExists(filter) Then
                             EnforceDelete = True
                             methodResultCheckList = DeleteRecordsByFilterArguments(filter, False, True)
@@ -908,15 +909,15 @@ Partial Public Class DebitNote
         If DebitDate = Constants.EmptyDateValue Then
             methodResultCheckList.Add(New ValidateRecordResult(FieldNames.DebitDate, "Debit Date must be specified."))  ': Error.
         End If
-        ' AppUserId and OrderId are rejected only when they equal 0.
-        If AppUserId = 0 Then
+        ' AppUserId and OrderId are rejected when 0 or less, which includes the -1 column default.
+        If AppUserId <= 0 Then
             methodResultCheckList.Add(New ValidateRecordResult(FieldNames.AppUserId, "App User must be specified."))  ': Error.
         End If
         ' The -1 column default is caught by this test.
         If DebitTypeId <= 0 Then
             methodResultCheckList.Add(New ValidateRecordResult(FieldNames.DebitTypeId, "Debit Type must be specified."))  ': Error.
         End If
-        If OrderId = 0 Then
+        If OrderId <= 0 Then
             methodResultCheckList.Add(New ValidateRecordResult(FieldNames.OrderId, "Order must be specified."))  ': Error.
         End If
 
@@ -2143,17 +2144,26 @@ Supplier.MarketerId,
 Supplier.SupplierId,
 Planting.SubVarietyId
 "
-        ' The filter is built from the first id in debitNoteIds; an empty list makes First
-        ' throw InvalidOperationException. The FilterArguments constructor also adds its
-        ' default deleted-date parameter to this filter.
-        Dim filters = New FilterArguments
-        filters.Id("=") = debitNoteIds.First
-        Using comm = Torvovia.Core.Data.CreateCommand(mSysArgs.Db, mDbTransaction,
-                                  filters, sql,
-                                  CreateWhereFromArrayList(filters),
-                                  String.Empty, filter)
-            Return ExecuteDataTable(mSysArgs, mDbTransaction, comm)
-        End Using
+        ' One query runs per distinct id in debitNoteIds and the results are merged into one table;
+        ' an empty list returns Nothing. The FilterArguments constructor also adds its
+        ' default deleted-date parameter to each filter.
+        Dim result As DataTable = Nothing
+        For Each debitNoteId In debitNoteIds.Distinct()
+            Dim filters = New FilterArguments
+            filters.Id("=") = debitNoteId
+            Using comm = Torvovia.Core.Data.CreateCommand(mSysArgs.Db, mDbTransaction,
+                                      filters, sql,
+                                      CreateWhereFromArrayList(filters),
+                                      String.Empty, filter)
+                Dim dt = ExecuteDataTable(mSysArgs, mDbTransaction, comm)
+                If result Is Nothing Then
+                    result = dt
+                Else
+                    result.Merge(dt)
+                End If
+            End Using
+        Next
+        Return result
     End Function
 
 #Region " GetDebitAmounts(IEnumerable(Of Integer))"

@@ -603,8 +603,12 @@ Public Class DebitNoteLine
             For i As Integer = 0 To checkedValues.Length - 1
                 Dim relatedId As Integer = CType(checkedValues(i), Integer)
                 .ClearFilterParameters()
+                .DebitNoteId = lId
+                .OrderLineId = relatedId
                 If Not RecordExists(filterArgs) Then
                     AddNew()
+                    Me.DebitNoteId = lId
+                    Me.OrderLineId = relatedId
                     Dim methodResult As IMethodResult = SaveRecord(False)
                     If methodResult.Result <> IMethodResult.MethodResultStatus.Successful Then
                         Return methodResult
@@ -615,6 +619,8 @@ Public Class DebitNoteLine
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim relatedId As Integer = CType(unCheckedValues(i), Integer)
                 .ClearFilterParameters()
+                .DebitNoteId = lId
+                .OrderLineId = relatedId
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim methodResult As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -716,9 +722,9 @@ Public Class DebitNoteLine
 
     Public Overrides Function ValidateRecord() As System.Collections.Generic.List(Of IValidateRecordResult)
         Dim myResults As New List(Of IValidateRecordResult)
-        ' Zero means not specified. Quantity is checked only for zero, so negative quantities
-        ' pass.
-        If Me.OrderLineId = 0 Then myResults.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Order Line must be specified."))
+        ' Zero means not specified; for Order Line the -1 column default also does. Quantity is
+        ' checked only for zero, so negative quantities pass.
+        If Me.OrderLineId = 0 OrElse Me.OrderLineId = -1 Then myResults.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Order Line must be specified."))
         If Me.Quantity = 0 Then myResults.Add(New ValidateRecordResult(FieldNames.Quantity, "Quantity must be specified."))
         If Me.DebitNoteId = 0 Then myResults.Add(New ValidateRecordResult(FieldNames.DebitNoteId, "Debit Note must be specified."))
         Return myResults

@@ -820,8 +820,12 @@ Public Class DebitNoteOperationalCost
                     For i = 0 To checkedValues.Length - 1
                         out_debitNoteOperationalCostId = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .DebitNoteId = intParentId
+                        .SundryCostTypeId = out_debitNoteOperationalCostId
                         If Not RecordExists(filterArgs) Then
                             AddNew()
+                            DebitNoteId = intParentId
+                            SundryCostTypeId = out_debitNoteOperationalCostId
                             Dim createResult As IMethodResult = SaveRecord(False)
                             If createResult.Result <> IMethodResult.MethodResultStatus.Success Then
                                 Return createResult
@@ -834,6 +838,8 @@ Public Class DebitNoteOperationalCost
                     For i = 0 To unCheckedValues.Length - 1
                         out_debitNoteOperationalCostId = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .DebitNoteId = intParentId
+                        .SundryCostTypeId = out_debitNoteOperationalCostId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays True on this instance after the loop. Later
                             ' DeleteRecord and GetDeleteFilterArguments calls on it therefore

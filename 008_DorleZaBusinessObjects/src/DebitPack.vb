@@ -568,7 +568,7 @@ Public Class DebitPack
 
 
         Try
-            Dim dbCmd As DbCommand = Me.SaveRecordDbCommandCreate(mDb, mbIsNew)
+            Using dbCmd As DbCommand = Me.SaveRecordDbCommandCreate(mDb, mbIsNew)
             Dim rowsaffected As Integer = Data.ExecuteNonQuery(mSysArgs, mDbTransaction, dbCmd)
             ' Zero rows means the update's WHERE found no row with this OldId and timestamp,
             ' because another user saved or removed it after this copy was read.
@@ -601,6 +601,7 @@ Public Class DebitPack
             Me.OldId = Me.ID
             mbIsNew = False
             Result.Result = IMethodResult.MethodResultStatus.Success
+            End Using
         Catch ex As Exception
             Result = New MethodResult("Error Saving Debit Pack", ex)
         End Try
@@ -637,6 +638,7 @@ Public Class DebitPack
             For idx As Integer = 0 To unCheckedValues.Length - 1
                 Id = CInt(unCheckedValues(idx))
                 .ClearFilterParameters()
+                .Id = Id
                 If Me.RecordExists(filterArgs) Then
                     Me.EnforceDelete = True
                     Dim mr As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -822,10 +824,10 @@ Public Class DebitPack
         Try
 
             Dim mResult As IMethodResult = Me.OpenRecord(value)
+            If mResult.Result <> IMethodResult.MethodResultStatus.Success Then Return mResult
             ' A record whose DeletedDate is already earlier than the server date counts as
             ' deleted, so without EnforceDelete the call returns Success and changes nothing.
             If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (Not Me.EnforceDelete) Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
-            If mResult.Result <> IMethodResult.MethodResultStatus.Success Then Return mResult
 
 
             ' Order matters: the delete check, then child deletion, then this row, then the
@@ -854,7 +856,7 @@ Public Class DebitPack
 
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
-            If TypeOf (ex) Is SqlException AndAlso (CType(ex, SqlException).ErrorCode = -2146232060) Then
+            If TypeOf (ex) Is SqlException AndAlso (CType(ex, SqlException).Number = 547) Then
                 ' Foreign Key Lookup Violation
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If

@@ -589,15 +589,20 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
 
       Case Else
         Dim pId As Integer = parentId
+        Dim parentIsPallet As Boolean = String.Equals(parentObjectTypeName, GetType(Pallet).Name, StringComparison.OrdinalIgnoreCase) OrElse String.Equals(parentObjectTypeName, GetType(Pallet).FullName, StringComparison.OrdinalIgnoreCase)
         Dim args As New FilterArguments()
         With args
           For intCount As Integer = 0 To checkedValues.Length - 1
 
             Dim checkedId As Integer = checkedValues(intCount)
             .ClearFilterParameters()
+            .DebitNoteId = If(parentIsPallet, checkedId, pId)
+            .PalletId = If(parentIsPallet, pId, checkedId)
 
             If Not RecordExists(args) Then
               AddNew()
+              DebitNoteId = If(parentIsPallet, checkedId, pId)
+              PalletId = If(parentIsPallet, pId, checkedId)
               ' Each loop stops at the first failed save or delete and returns that result.
               ' Changes already made in earlier iterations are not undone here.
               Dim mResult = SaveRecord(False)
@@ -611,6 +616,8 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
             Dim unCheckedId As Integer = unCheckedValues(intCount)
 
             .ClearFilterParameters()
+            .DebitNoteId = If(parentIsPallet, unCheckedId, pId)
+            .PalletId = If(parentIsPallet, pId, unCheckedId)
             If RecordExists(args) Then
               EnforceDelete = True
               Dim mResult = DeleteRecordsByFilterArguments(args, False, True)
@@ -808,7 +815,7 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
           Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch e As Exception
           If TypeOf e Is SqlException Then
-            If (CType(e, SqlException).ErrorCode = -2146232060) Then
+            If (CType(e, SqlException).Number = 547) Then
               Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(e.Message), e)
                 End If
           End If

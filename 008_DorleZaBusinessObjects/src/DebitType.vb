@@ -490,6 +490,7 @@ Public Class DebitType
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim myItemId As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .Id() = myItemId
                         If Not RecordExists(myFilterArgs) Then
                             AddNew()
                             Dim myResult As IMethodResult = SaveRecord(False)
@@ -501,6 +502,7 @@ Public Class DebitType
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim myItemId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id() = myItemId
                         If RecordExists(myFilterArgs) Then
                             EnforceDelete = True 'we are saving a checklist and hence need to Enforce Delete
                             Dim myResult As IMethodResult = DeleteRecordsByFilterArguments(myFilterArgs, False, True)
@@ -730,10 +732,10 @@ Public Class DebitType
                     Return New MethodResult(MethodResultStatus.Successful)
 
                 Catch ex As Exception
-                    ' Only a SqlException with this ErrorCode goes through the foreign-key
+                    ' Only a SqlException with this error number goes through the foreign-key
                     ' constraint message. Every other failure, including other SQL errors, gets
                     ' the generic message with the exception text.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Debit Type' Record: " & ex.Message, ex)

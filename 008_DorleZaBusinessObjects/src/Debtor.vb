@@ -533,6 +533,7 @@ Public Class Debtor
                     For cnt As Integer = 0 To checkedValues.Length - 1
                         childId = checkedValues(cnt)
                         .ClearFilterParameters()
+                        .Id("=") = childId
                         If Not RecordExists(filterArgs) Then
                             ' The record doesn't already exist so add new record 
                             AddNew()
@@ -546,6 +547,7 @@ Public Class Debtor
                     For cnt As Integer = 0 To unCheckedValues.Length - 1
                         childId = unCheckedValues(cnt)
                         .ClearFilterParameters()
+                        .Id("=") = childId
                         If RecordExists(filterArgs) Then
                             ' The record already exists so delete the record
                             EnforceDelete = True
@@ -750,16 +752,16 @@ Public Class Debtor
                 Dim result As IMethodResult
                 Try
                     result = OpenRecord(value)
+                    If result.Result <> IMethodResult.MethodResultStatus.OK Then
+                        Return result
+                    End If
+
                     ' A record whose DeletedDate lies before the server's current date counts
                     ' as already deleted and is reported OK without any further work, unless
                     ' EnforceDelete is set. The server date is used, not the client clock.
                     If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         ' Record has already been deleted
                         Return New MethodResult(IMethodResult.MethodResultStatus.OK)
-                    End If
-
-                    If result.Result <> IMethodResult.MethodResultStatus.OK Then
-                        Return result
                     End If
 
                     ' Check Client Code to see if there are any warnings which prevent this record being deleted
@@ -801,7 +803,7 @@ Public Class Debtor
                     ' CreateForeignKeyConstraintErrorMessage instead of the generic delete
                     ' message below.
                     If TypeOf ex Is SqlClient.SqlException Then
-                        If CType(ex, SqlClient.SqlException).ErrorCode = &H80131904 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

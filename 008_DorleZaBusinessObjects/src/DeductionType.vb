@@ -594,6 +594,7 @@ Public Class DeductionType
             _Id = CInt(unCheckedValues(idx))
             With fa
                 .ClearFilterParameters()
+                .Id("=") = _Id
                 If RecordExists(fa) Then
                     EnforceDelete = True
                     Dim rtnResult As IMethodResult = DeleteRecordsByFilterArguments(fa, False, True)
@@ -872,7 +873,7 @@ Public Class DeductionType
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch _ex As Exception
                     If TypeOf _ex Is SqlException Then
-                        If CType(_ex, SqlException).ErrorCode = -2146232060 Then
+                        If CType(_ex, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(_ex.Message), _ex)
                         End If
                     End If

@@ -607,6 +607,7 @@ Public Class DefaultTransportCost
                     For iNdEx As Integer = 0 To unCheckedValues.Length - 1
                         Dim keyId As Integer = unCheckedValues(iNdEx)
                         .ClearFilterParameters()
+                        .Id = keyId
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim result As Torvovia.Interfaces.IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -773,7 +774,7 @@ Public Class DefaultTransportCost
                 Dim result As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage)
                 If result Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     methodResult.Result = IMethodResult.MethodResultStatus.OK
                 Else
@@ -816,7 +817,7 @@ Public Class DefaultTransportCost
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.OK)
                 Catch ex As Exception
-                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Default Transport Cost' Record: " & ex.Message, ex)

@@ -510,8 +510,12 @@ Public Class DeletedPack
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim checkedId As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .PalletId("=") = objId
+                        .PackId("=") = checkedId
                         If Not RecordExists(x) Then
                             AddNew()
+                            PalletId = objId
+                            PackId = checkedId
                             Dim r1 As IMethodResult = SaveRecord(False) 'don't send individual events as above.
                             If r1.Result <> IMethodResult.MethodResultStatus.Ok Then Return r1
                         End If
@@ -520,6 +524,8 @@ Public Class DeletedPack
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .PalletId("=") = objId
+                        .PackId("=") = unCheckedId
                         If RecordExists(x) Then
                             EnforceDelete = True
                             Dim result2 As IMethodResult = DeleteRecordsByFilterArguments(x, False, True)
@@ -637,7 +643,7 @@ Public Class DeletedPack
             ' Excludes this record itself; a new record has ID 0. Together with the PackId filter,
             ' this means a second record for the same Pack is refused.
             .Id("<>") = CInt(ID)
-            If RecordCount(x) > 0 Then errors.Add(New ValidateRecordResult(FieldNames.PackId, "A record with this Pack already exists.  Note: Check for any deleted record(s) which may conflict and reactivate if necessary."))
+            If Not (SkipDbUniquesness AndAlso IsNew) AndAlso RecordCount(x) > 0 Then errors.Add(New ValidateRecordResult(FieldNames.PackId, "A record with this Pack already exists.  Note: Check for any deleted record(s) which may conflict and reactivate if necessary."))
             ' A stale timestamp is reported as a validation error, so SaveRecord returns it before
             ' any SQL is run.
             If Not IsTimeStampCurrent() Then errors.Add(New ValidateRecordResult(FieldNames.ConcurTimeStamp, ConcurrencyErrorMessage))

@@ -743,9 +743,10 @@ Public Property DeletedDate() As Date
     End Sub
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         ValidateRecord = New List(Of IValidateRecordResult)
-        ' A value of 0 in any of the three fields is reported as not specified.
-        If SourceFacilityId = 0 Then ValidateRecord.Add(New ValidateRecordResult(FieldNames.SourceFacilityId, "Source Facility must be specified."))
-        If RegionId = 0 Then ValidateRecord.Add(New ValidateRecordResult(FieldNames.RegionId, "Region must be specified."))
+        ' A value of 0 in any of the three fields, or the -1 column default for facility and region,
+        ' is reported as not specified.
+        If SourceFacilityId <= 0 Then ValidateRecord.Add(New ValidateRecordResult(FieldNames.SourceFacilityId, "Source Facility must be specified."))
+        If RegionId <= 0 Then ValidateRecord.Add(New ValidateRecordResult(FieldNames.RegionId, "Region must be specified."))
         If DeliveryDays = 0 Then ValidateRecord.Add(New ValidateRecordResult(FieldNames.DeliveryDays, "Delivery Days must be specified."))
     End Function
     Protected Overridable Sub ValidateRecordUsingDatabase(ByVal errors As List(Of IValidateRecordResult))
@@ -801,7 +802,7 @@ Public Property DeletedDate() As Date
                 With providerResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                         End If
                         .Result = IMethodResult.MethodResultStatus.Successful
                     Else

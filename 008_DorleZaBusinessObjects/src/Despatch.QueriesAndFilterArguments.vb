@@ -79,7 +79,7 @@ INNER JOIN Planting ON Planting.PlantingId = Batch.PlantingId
 GROUP BY DespatchPallet.DespatchId
 )
 "
-            Dim fromClause As String = "SELECT DespatchId FROM Despatch INNER JOIN [Order] ON Despatch.OrderID = [Order].OrderID"
+            Dim fromClause As String = "SELECT Despatch.DespatchId FROM Despatch INNER JOIN [Order] ON Despatch.OrderID = [Order].OrderID"
             Dim args As New FilterArguments()
             args.Id("<>") = -1
             args.Exported("=") = True
@@ -91,7 +91,7 @@ GROUP BY DespatchPallet.DespatchId
             If seasonId > 0 Then
                 ' A WITH block has to open the statement, so the CTE is prepended to the SELECT
                 ' and only when the season filter that names cte_DespatchSeason is added.
-                fromClause = cteDespatchSeason & fromClause
+                fromClause = cteDespatchSeason & fromClause & " INNER JOIN cte_DespatchSeason ON Despatch.DespatchID = cte_DespatchSeason.DespatchId"
                 args.AddParameter("cte_DespatchSeason", "SeasonId", DbType.Int32, seasonId, "=")
             End If
             ' Passing EmptyDateValue leaves the despatch date without a lower bound.
@@ -166,7 +166,7 @@ Despatch ON [Order].OrderID = Despatch.OrderID"
         Dim args As New FilterArguments
         args.Id("=") = despatchId
 
-        args.AddDefaultDeletedDateParameter("[dbo].[CreditNote]", "DeletedDate")
+        args.AddDefaultDeletedDateParameter("[dbo].[DebitNote]", "DeletedDate")
 
         ' Debit notes are linked through the order in the same way as credit notes, so all debit
         ' notes on the despatch's order are returned.
@@ -268,8 +268,9 @@ Despatch.EstimatedArrivalDate, Despatch.DespatchDate, Despatch.DespatchRef,
         ' Any failure is rethrown to the caller, unlike the list methods above, which swallow
         ' errors.
         Try
-            Dim dbCommand As DbCommand = Torvovia.Core.Data.CreateCommand(mSysArgs, mDbTransaction, filterParameters, sqlStatement, sWhere, "")
-            GetDespatchPackagingDetailsForExport = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, dbCommand)
+            Using dbCommand As DbCommand = Torvovia.Core.Data.CreateCommand(mSysArgs, mDbTransaction, filterParameters, sqlStatement, sWhere, "")
+                GetDespatchPackagingDetailsForExport = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, dbCommand)
+            End Using
 
         Catch ex As Exception
             Throw ex

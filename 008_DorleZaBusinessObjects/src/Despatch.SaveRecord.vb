@@ -219,6 +219,7 @@ Partial Public Class Despatch
                         oId = unCheckedValues(idx)
 
                         .ClearFilterParameters()
+                        .Id("=") = oId
                         If Me.RecordExists(args) = True Then ' Delete the record
                             ' EnforceDelete is left set after this call returns.
                             EnforceDelete = True

@@ -32,7 +32,7 @@ Partial Public Class Despatch
             If Not mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                 result.Result = IMethodResult.MethodResultStatus.DeleteError
             Else
-                If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, ID)
+                If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, value)
 
                 result.Result = IMethodResult.MethodResultStatus.Successful
             End If
@@ -100,7 +100,7 @@ Partial Public Class Despatch
                 ' Errors are returned in the result rather than rethrown. Only a SqlException
                 ' carrying the error code below gets the foreign-key wording.
                 If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                    If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         ' Error message regarding conflict with foreign key reference
                         result = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else

@@ -90,6 +90,7 @@ Partial Public Class Despatch
     End Function
 
     Public Overrides Function FetchListForComboControl(filterArgs As IFilterArguments) As System.Data.DataTable
+        If filterArgs Is Nothing Then filterArgs = New Despatch.FilterArguments()
         Dim criteria As String = filterArgs.OptionalStringArgument
         Dim orderBySql As String, groupBySql As String, CamposSql As String, fromSql As String
         ' As in ListAsDataTable, Nothing matches "" here, and any other value throws.

@@ -333,10 +333,10 @@ Facility ON ir.SourceFacilityId = Facility.FacilityId  "
     ' despatch date does not get conveted into datetime in the where clause function
     If despatchDate <> Constants.EmptyDateValue Then
       fParams.Add(New FilterParameter("ir", "DespatchDate", DbType.DateTime, despatchDate.Date, ">=", "StartDespatchDate"))
-      ' The end bound is one tick before the next midnight, so 5 Mar gives 5 Mar 00:00 to 5 Mar
-      ' 23:59:59.9999999. Separate parameter names are needed because the same column is filtered
+      ' The end bound is strictly before the next midnight, so 5 Mar gives 5 Mar 00:00 up to but
+      ' not including 6 Mar 00:00. Separate parameter names are needed because the same column is filtered
       ' twice.
-      fParams.Add(New FilterParameter("ir", "DespatchDate", DbType.DateTime, despatchDate.Date.AddTicks(-1).AddDays(1), "<=", "EndDespatchDate"))
+      fParams.Add(New FilterParameter("ir", "DespatchDate", DbType.DateTime, despatchDate.Date.AddDays(1), "<", "EndDespatchDate"))
     Else
       ' With no date given, the search covers despatches after the server date less 14 days, not
       ' the client date.
@@ -434,12 +434,12 @@ WHERE (Despatch.DespatchID = @DespatchId)"
     Try
 
       Dim cmd = db.GetSqlStringCommand(sql)
-      ' Errors are swallowed here, and the result is then treated as not blocked.
+      ' Errors are passed on to the caller rather than being treated as not blocked.
       results = CType(FetchList(fargs, sql, whereString, String.Empty, String.Empty), DataTable)
 
     Catch ex As Exception
-      ' probably because this was called from SaveRecord and we are printing an order and the allocate pack is not enabled 
-      ' which is fine, just it cannot handle a load of data elements from the view
+      ' A failed query is passed on; treating it as "not blocked" would let a blocked customer through.
+      Throw
     End Try
 
     If results Is Nothing OrElse results.AsEnumerable.Count = 0 Then

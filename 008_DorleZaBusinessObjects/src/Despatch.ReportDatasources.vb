@@ -94,11 +94,6 @@ Partial Public Class Despatch
           Return result
         End If
 
-        ' ignoreWarnings skips opening the record, so the consigned and exported checks never run.
-        If ignoreWarnings Then
-          Return New MethodResult(IMethodResult.MethodResultStatus.Success)
-        End If
-
         ' The record is reopened inside the same transaction, with value as its id. Any failure
         ' status from OpenRecord is passed back unchanged.
         despatchRecord = New Despatch(mSysArgs, mDbTransaction)
@@ -107,14 +102,20 @@ Partial Public Class Despatch
           Return openResult
         End If
 
-        ' Both of these return Warning, not Failed. A caller that repeats the call with
+        If despatchRecord.Exported Then
+          result.ErrorMessage = "Despatch has been invoiced. Cannot delete"
+          Return result
+        End If
+
+        ' ignoreWarnings skips the consigned check below.
+        If ignoreWarnings Then
+          Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+        End If
+
+        ' This returns Warning, not Failed. A caller that repeats the call with
         ' ignoreWarnings True gets Success.
         If despatchRecord.ConsignmentId > 0 Then
           Return New MethodResult(IMethodResult.MethodResultStatus.Warning, "Despatch has been consigned")
-        End If
-
-        If despatchRecord.Exported Then
-          Return New MethodResult(IMethodResult.MethodResultStatus.Warning, "Despatch has been invoiced. Cannot delete")
         End If
 
         If Len(result.WarningMessage) > 0 Then
@@ -151,9 +152,8 @@ Partial Public Class Despatch
       errors.Add("ISO Code for Container Type must be specified")
       validatedOK = False
     End If
-    ' Only the sum is tested, so either weight alone passes. A tare of 2200 with a gross of 0 is
-    ' accepted.
-    If despatch.ContainerTareWeight + despatch.GrossWeight <= 0 Then
+    ' Each weight is tested on its own, so both must be above zero.
+    If despatch.ContainerTareWeight <= 0 OrElse despatch.GrossWeight <= 0 Then
       errors.Add("Container Tare Weight and Gross Weight must be specified")
       validatedOK = False
     End If
@@ -231,7 +231,7 @@ Partial Public Class Despatch
         Return Data.ExecuteDataTable(mSysArgs, mDbTransaction, oCmd)
       End Using
     Catch ex As Exception
-      Return Nothing
+      Throw
     End Try
   End Function
 
@@ -255,7 +255,7 @@ Partial Public Class Despatch
         Return Data.ExecuteDataTable(mSysArgs, mDbTransaction, oCmd)
       End Using
     Catch ex As Exception
-      Return Nothing
+      Throw
     End Try
   End Function
 

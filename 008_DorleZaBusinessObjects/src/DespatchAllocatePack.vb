@@ -653,9 +653,13 @@ Public Class DespatchAllocatePack
                    For recCnt = 0 To checkedValues.Length - 1
                        Dim itemId As Integer = checkedValues(recCnt)
                        .ClearFilterParameters()
+                       .DespatchId("=") = iParentID
+                       .PackId("=") = itemId
                        If Not RecordExists(filterArgs) Then
                            'If the orderline does not exist then create it
                            AddNew()
+                           Me.DespatchId = iParentID
+                           Me.PackId = itemId
 
                            ' Detail rows are saved without a broadcast.
                            opResult = SaveRecord(False) 'No need to broadcast an event for detail record
@@ -672,6 +676,8 @@ Public Class DespatchAllocatePack
                    For recCnt = 0 To unCheckedValues.Length - 1
                        Dim itemId As Integer = unCheckedValues(recCnt)
                        .ClearFilterParameters()
+                       .DespatchId("=") = iParentID
+                       .PackId("=") = itemId
                        If RecordExists(filterArgs) Then
                            'If the orderline exists then delete it
                            EnforceDelete = True

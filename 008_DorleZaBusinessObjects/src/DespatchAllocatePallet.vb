@@ -504,9 +504,13 @@ Required(ErrorMessage:="Pallet is required"), _
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim value As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .DespatchId = myParentId
+                        .PalletId = value
                         ' Each checked value is tested with a freshly cleared filter set.
                         If Not RecordExists(CType(myTempArgs, IFilterArguments)) Then
                             AddNew()
+                            Me.DespatchId = myParentId
+                            Me.PalletId = value
                             Dim myResult As IMethodResult = SaveRecord(False)
                             If myResult.Result <> IMethodResult.MethodResultStatus.OK Then Return myResult
                         End If
@@ -514,6 +518,8 @@ Required(ErrorMessage:="Pallet is required"), _
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim value As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .DespatchId = myParentId
+                        .PalletId = value
                         If RecordExists(CType(myTempArgs, IFilterArguments)) Then
                             ' force delete
                             EnforceDelete = True

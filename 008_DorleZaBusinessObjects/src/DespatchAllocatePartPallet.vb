@@ -787,6 +787,8 @@ Public Class DespatchAllocatePartPallet
                     For index = 0 To unCheckedValues.Length - 1
                         Dim childId As Integer = unCheckedValues(index)
                         .ClearFilterParameters()
+                        .DespatchId("=") = intParentId
+                        .PalletId("=") = childId
                         If Me.RecordExists(FA) Then         'There is an matching entry - delete it.
                             Me.EnforceDelete = True         'Force the deletion.
                             Dim oResult As IMethodResult = Me.DeleteRecordsByFilterArguments(FA, False, True)
@@ -932,19 +934,19 @@ Public Class DespatchAllocatePartPallet
 
         Dim errors As New List(Of IValidateRecordResult)
 
-        If DespatchId() = 0 Then
+        If DespatchId() <= 0 Then
             errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Despatch must be specified."))
         End If
 
-        If PalletId() = 0 Then
+        If PalletId() <= 0 Then
             errors.Add(New ValidateRecordResult(FieldNames.PalletId, "Pallet must be specified."))
         End If
 
-        If ProductId() = 0 Then
+        If ProductId() <= 0 Then
             errors.Add(New ValidateRecordResult(FieldNames.ProductId, "Product must be specified."))
         End If
 
-        If SupplierId() = 0 Then
+        If SupplierId() <= 0 Then
             errors.Add(New ValidateRecordResult(FieldNames.SupplierId, "Supplier must be specified."))
         End If
 

@@ -107,7 +107,7 @@ Partial Public Class Despatch
                 Dim dt As DataTable = Data.ExecuteDataTable(mSysArgs, mDbTransaction, cmd)
                 If dt.Rows.Count > 0 Then
                     ' Zero when no rows match the despatch and supplier.
-                    retVal = (From row In dt Select row.NzInt("Weight")).Sum
+                    retVal = (From row In dt Where Not row.IsNull("Weight") Select CDec(row("Weight"))).Sum
                 End If
             End Using
             Return retVal
@@ -164,6 +164,7 @@ Partial Public Class Despatch
         ' Process the IDs in batches of 2000
         For Each batch In despatchIds.InBatches(2000)
             ' Add the current batch as a filter parameter
+            filterArgs = New FilterArguments
             filterArgs.AddParameter(TableName, "DespatchID", DbType.Int32, batch.ToList, "=")
 
             ' Create WHERE clause for the current batch
@@ -316,7 +317,12 @@ Partial Public Class Despatch
                             result = Nothing
                         Else
                             orderline.Quantity = 0
-                            orderline.SaveRecord()
+                            result = orderline.SaveRecord()
+                            If result.Result <> IMethodResult.MethodResultStatus.Success Then
+                                errMsg = result.ErrorMessage
+                                Return False
+                            End If
+                            result = Nothing
                         End If
                     Else
                         loggingString &= "RecalculateOrderlines: " & "Has Allocated or Dispatched Pallets." & vbCrLf
@@ -380,10 +386,10 @@ Partial Public Class Despatch
                 Dim address As String = $"{row.NzStr("GardeLinAddress")} "
                 Dim lines As String() = address.Split(New String() {Environment.NewLine}, StringSplitOptions.None)
                 Dim index = 0
-                lines = lines.Where(Function(l)
+                lines = lines.Where(Function(l, i)
                                         If Not String.IsNullOrWhiteSpace(l) Then
-                                            lines(index) = lines(index).Trim(",")
-                                            If Not String.IsNullOrWhiteSpace(lines(index)) Then
+                                            lines(i) = lines(i).Trim(",")
+                                            If Not String.IsNullOrWhiteSpace(lines(i)) Then
                                                 index += 1
                                                 Return True
                                             End If

@@ -476,8 +476,12 @@ Imports System.Data.Common
             For Each oChildValue In checkedValues
                 Dim childId As Integer = oChildValue
                 .ClearFilterParameters()
+                .DespatchId() = OrgParentId
+                .PackTypeId() = childId
                 If Not RecordExists(filterArgs) Then
                     AddNew()
+                    Me.DespatchId = OrgParentId
+                    Me.PackTypeId = childId
                     Dim meth As IMethodResult = SaveRecord(False)
                     If meth.Result <> IMethodResult.MethodResultStatus.Successful Then
                         Return meth
@@ -489,6 +493,8 @@ Imports System.Data.Common
             For Each oChildValue In unCheckedValues
                 Dim childId As Integer = oChildValue
                 .ClearFilterParameters()
+                .DespatchId() = OrgParentId
+                .PackTypeId() = childId
                 If RecordExists(filterArgs) Then
                     Me.EnforceDelete = True
                     Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -592,13 +598,13 @@ Imports System.Data.Common
         If Cost = 0 Then
             errorList.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Cost must be specified."))
         End If
-        If DespatchId = 0 Then
+        If DespatchId <= 0 Then
             errorList.Add(New ValidateRecordResult("DespatchId", "Despatch must be specified."))
         End If
         If PackTypeId = 0 Then
             errorList.Add(New ValidateRecordResult("PackTypeId", "Pack Type must be specified."))
         End If
-        If PackTypeId <= 0 Then
+        If PackTypeId < 0 Then
             errorList.Add(New ValidateRecordResult("PackTypeId", "Pack Type must be specified."))
         End If
 
@@ -671,7 +677,7 @@ Imports System.Data.Common
             End If
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
         Catch ex As Exception
-            If TypeOf (ex) Is SqlClient.SqlException AndAlso (CType(ex, SqlClient.SqlException).ErrorCode = -2146232060) Then
+            If TypeOf (ex) Is SqlClient.SqlException AndAlso (CType(ex, SqlClient.SqlException).Number = 547) Then
                 ' Foreign constraint error.. return a more friendly meaningfull response
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
@@ -1228,9 +1234,11 @@ Imports System.Data.Common
         Dim SQL = "SELECT  DespatchCostId, Cost, DespatchId, PackTypeId, DeletedDate, CreatedDateTime, ConcurTimeStamp" & " FROM [dbo].[DespatchCost]"
 
 
-        Dim dbCmd As DbCommand = CreateCommand(mSysArgs, mDbTransaction, filterParams, SQL)
-        ' No DeletedDate condition is added, so a soft-deleted row for the pair can be opened.
-        Dim meth As IMethodResult = OpenRecordByCommand(dbCmd)
+        Dim meth As IMethodResult
+        Using dbCmd As DbCommand = CreateCommand(mSysArgs, mDbTransaction, filterParams, SQL)
+            ' No DeletedDate condition is added, so a soft-deleted row for the pair can be opened.
+            meth = OpenRecordByCommand(dbCmd)
+        End Using
         If meth.Result <> IMethodResult.MethodResultStatus.Successful Then
             errMsg = meth.ErrorMessage
             Return False
@@ -1263,6 +1271,7 @@ Imports System.Data.Common
             filterClause = filterClause & " AND (DespatchCostId <> @ExcludeKey)"
         End If
         sqlCmd = New SqlClient.SqlCommand(filterClause)
+        Try
         sqlCmd.Parameters.Add("@DespatchId", SqlDbType.VarChar).Value = despatchId
         sqlCmd.Parameters.Add("@PackTypeId", SqlDbType.VarChar).Value = packTypeId
 
@@ -1278,6 +1287,9 @@ Imports System.Data.Common
         Else
             Return CInt(mDb.ExecuteScalar(sqlCmd, mDbTransaction)) > 0
         End If
+        Finally
+            sqlCmd.Dispose()
+        End Try
 
 
     End Function

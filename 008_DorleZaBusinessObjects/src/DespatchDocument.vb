@@ -597,6 +597,7 @@ Public Class [DespatchDocument]
      For i As Integer = 0 To checkedValues.Length - 1
       Dim id As Integer = CInt(checkedValues.GetValue(i))
       .ClearFilterParameters()
+      .Id() = id
       If Not RecordExists(CType(filterArgs, IFilterArguments)) Then
        AddNew()
        Dim result As IMethodResult = SaveRecord(False)
@@ -609,6 +610,7 @@ Public Class [DespatchDocument]
      For i As Integer = 0 To unCheckedValues.Length - 1
       Dim id As Integer = CInt(unCheckedValues.GetValue(i))
       .ClearFilterParameters()
+      .Id() = id
       If RecordExists(CType(filterArgs, IFilterArguments)) Then
        EnforceDelete = True
        Dim unCheckResult As IMethodResult = DeleteRecordsByFilterArguments(CType(filterArgs, IFilterArguments), False, True)
@@ -801,13 +803,13 @@ Public Class [DespatchDocument]
     Try
      Result = CType(OpenRecord(value), IMethodResult)
 
+     If Result.Result <> IMethodResult.MethodResultStatus.Succeeded Then
+      Return Result
+     End If
+
      ' Already been deleted
      If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
       Return New MethodResult(IMethodResult.MethodResultStatus.Succeeded)
-     End If
-
-     If Result.Result <> IMethodResult.MethodResultStatus.Succeeded Then
-      Return Result
      End If
 
      ' If record delete cannot be performed then quit

@@ -877,8 +877,12 @@ Public Class DespatchHandlingUnitSummary
                 Dim childId As Integer = checkedValues(i)
 
                 .ClearFilterParameters()
+                .DespatchId = parentDespatchId
+                .HandlingUnitId = childId
                 If Not RecordExists(args) Then
                     AddNew()
+                    Me.DespatchId = parentDespatchId
+                    Me.HandlingUnitId = childId
                     Dim res As Torvovia.Interfaces.IMethodResult = SaveRecord(False)
                     If res.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then
                         Return res
@@ -890,6 +894,8 @@ Public Class DespatchHandlingUnitSummary
                 Dim childId As Integer = unCheckedValues(i)
 
                 .ClearFilterParameters()
+                .DespatchId = parentDespatchId
+                .HandlingUnitId = childId
                 If RecordExists(args) Then
                     Me.EnforceDelete = True
                     Dim res As Torvovia.Interfaces.IMethodResult = DeleteRecordsByFilterArguments(args, False, True)
@@ -1120,7 +1126,7 @@ Public Class DespatchHandlingUnitSummary
         Catch ex As Exception
             ' SQL errors with this code get the foreign-key constraint message. Every other
             ' failure gets the generic message.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Despatch Handling Unit Summary' Record: " + ex.Message, ex)
@@ -2178,16 +2184,18 @@ Public Class DespatchHandlingUnitSummary
             ' holding 5 with packQty -2 is saved as 3. With packQty -5 or lower it reaches 0 or
             ' less and is removed below.
             dDsl.Quantity += packQty
-            res = dDsl.SaveRecord
-            If res.Result <> IMethodResult.MethodResultStatus.Successful Then
-                Throw New Exception(res.ErrorMessage)
+            If dDsl.Quantity > 0 OrElse dDsl.mbIsNew Then
+                res = dDsl.SaveRecord
+                If res.Result <> IMethodResult.MethodResultStatus.Successful Then
+                    Throw New Exception(res.ErrorMessage)
+                End If
             End If
 
             ' This is read after the save and before any delete, so the despatch reference is
             ' still at hand for the inventory adjustment even when the line itself is removed.
             refDespatchRef = dDsl.Despatch.DespatchRef
 
-            ' The line is saved first even when it falls to zero or below, and only then removed.
+            ' A stored line that falls to zero or below is removed without being saved first.
             ' EnforceDelete makes DeleteRecord skip its early return for rows whose DeletedDate is
             ' already past.
             If dDsl.Quantity <= 0 Then

@@ -809,6 +809,8 @@ Imports System.ComponentModel
                         Dim nUnChecked As Integer = CInt(unCheckedValues(x))
                         '
                         .ClearFilterParameters()
+                        .DespatchId = nParentId
+                        .PackId = nUnChecked
                         '
                         If RecordExists(args) Then
                             EnforceDelete = True
@@ -1032,10 +1034,10 @@ Imports System.ComponentModel
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                         '
                     Catch oEx As Exception
-                        ' A SqlException with this ErrorCode is reported through
-                        ' CreateForeignKeyConstraintErrorMessage. Any other failure returns
-                        ' with a 'Despatch Pack' prefix on its message.
-                        If TypeOf oEx Is System.Data.SqlClient.SqlException AndAlso DirectCast(oEx, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        ' A SqlException with this error Number (constraint conflict) is
+                        ' reported through CreateForeignKeyConstraintErrorMessage. Any other
+                        ' failure returns with a 'Despatch Pack' prefix on its message.
+                        If TypeOf oEx Is System.Data.SqlClient.SqlException AndAlso DirectCast(oEx, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(oEx.Message), oEx)
                         Else
                             Return New MethodResult("Error Deleting 'Despatch Pack' Record: " & oEx.Message, oEx)

@@ -506,6 +506,8 @@ Public Class DespatchPackagingMaterialSummary
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim value As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .DespatchId("=") = parentIdValue
+                        .PackagingMaterialId("=") = value
                         If RecordExists(f) Then
                             ' EnforceDelete is set on this instance and is not reset here, so it
                             ' also affects later deletes and GetDeleteFilterArguments.
@@ -610,11 +612,11 @@ Public Class DespatchPackagingMaterialSummary
     Public Overrides Function ValidateRecord() As System.Collections.Generic.List(Of Torvovia.Interfaces.IValidateRecordResult)
         Dim validationErrors As New List(Of Torvovia.Interfaces.IValidateRecordResult)
 
-        ' Only 0 fails here. The -1 column default set by AddNew is not rejected by this check.
-        If Me.PackagingMaterialId = CInt(0) Then
+        ' Both 0 and the -1 column default set by AddNew fail here.
+        If Me.PackagingMaterialId = CInt(0) OrElse Me.PackagingMaterialId = CInt(-1) Then
             validationErrors.Add(New Torvovia.Core.ValidateRecordResult(DISPLAY_FIELDNAME, "Packaging Material must be specified."))
         End If
-        If Me.DespatchId = CInt(0) Then
+        If Me.DespatchId = CInt(0) OrElse Me.DespatchId = CInt(-1) Then
             validationErrors.Add(New Torvovia.Core.ValidateRecordResult(DespatchPackagingMaterialSummary.FieldNames.DespatchId, "Despatch must be specified."))
         End If
         ' Only exact zero is rejected, so negative quantities pass. ChargeRate has no check, so
@@ -715,9 +717,9 @@ Public Class DespatchPackagingMaterialSummary
                             Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
                         End With
                     Catch ex As Exception
-                        ' A SqlException with this ErrorCode is reported with the foreign-key
+                        ' A SqlException with error number 547 is reported with the foreign-key
                         ' constraint message. Any other exception gets the generic message.
-                        If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         Else
 
@@ -1244,7 +1246,7 @@ Public Class DespatchPackagingMaterialSummary
             .Columns.Add(col)
 
             col = New DataColumn(DISPLAY_FIELDNAME, GetType(Integer))
-            ' -1 marks "no packaging material chosen". ValidateRecord rejects only 0, not -1.
+            ' -1 marks "no packaging material chosen". ValidateRecord rejects both 0 and -1.
             col.DefaultValue = -1
             .Columns.Add(col)
 

@@ -441,8 +441,12 @@ Public Class DespatchPallet
                 fltArgs = jObj
                 For Each chkVal As Integer In checkedValues
                     fltArgs.ClearFilterParameters()
+                    fltArgs.DespatchId = parId
+                    fltArgs.PalletId = chkVal
                     If Not RecordExists(jObj) Then
                         AddNew()
+                        DespatchId = parId
+                        PalletId = chkVal
                         Dim rslt As IMethodResult = SaveRecord(False)
                         If rslt.Result <> IMethodResult.MethodResultStatus.Result Then
                             Return rslt
@@ -451,6 +455,8 @@ Public Class DespatchPallet
                 Next
                 For Each chkVal As Integer In unCheckedValues
                     fltArgs.ClearFilterParameters()
+                    fltArgs.DespatchId = parId
+                    fltArgs.PalletId = chkVal
                     If RecordExists(jObj) Then
                         EnforceDelete = True
                         Dim rslt As IMethodResult = DeleteRecordsByFilterArguments(jObj, False, True)
@@ -589,7 +595,7 @@ Public Class DespatchPallet
                     mResult = New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Result)
 
                 Catch ex As System.Exception
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New Torvovia.Core.MethodResult("Error Deleting 'Despatch Pallet' Record: " & ex.Message, ex)

@@ -797,9 +797,13 @@ Public Class DespatchPalletSummary
                         record = checkedValues(i)
                         ' Make sure record by the filter arguments doesn't exist
                         .ClearFilterParameters()
+                        .DespatchId = parentIdValue
+                        .PalletTypeId = record
                         If Not RecordExists(filterArgs) Then
                             ' Create a new record
                             AddNew()
+                            DespatchId = parentIdValue
+                            PalletTypeId = record
                             Dim saveResult As IMethodResult = SaveRecord(False)
                             If saveResult.Result <> IMethodResult.MethodResultStatus.OK Then
                                 Return saveResult
@@ -813,6 +817,8 @@ Public Class DespatchPalletSummary
                         record = unCheckedValues(i)
                         ' Make sure record by the filter arguments exists
                         .ClearFilterParameters()
+                        .DespatchId = parentIdValue
+                        .PalletTypeId = record
                         If RecordExists(filterArgs) Then
                             ' delete the opposite of the new record
                             EnforceDelete = True
@@ -1038,8 +1044,8 @@ Public Class DespatchPalletSummary
 
                 Catch ex As Exception
                     'presentation level to handle correctly
-                    If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
-                        ' SqlExceptions carrying this ErrorCode get the framework's
+                    If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
+                        ' SqlExceptions carrying this error number get the framework's
                         ' foreign-key constraint message; every other error gets the generic
                         ' message below.
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
@@ -1695,7 +1701,7 @@ Public Class DespatchPalletSummary
     ''' <summary>
     ''' Sums the quantities of live credit lines on live credit notes for this despatch and
     ''' pallet type, excluding the given order line. ISNULL turns an empty sum into 0. Any
-    ''' exception also returns 0, so a failed query looks the same as nothing credited.
+    ''' exception is passed on to the caller.
     ''' </summary>
     Private Function CalculateAlreadyCredited(ByVal despatchIdValue As Integer, ByVal orderLineIdValue As Integer, ByVal palletTypeIdValue As Integer) As Integer
         Try
@@ -1721,7 +1727,7 @@ Public Class DespatchPalletSummary
             End Using
             Return nQty
         Catch ex As Exception
-            Return 0
+            Throw
         End Try
     End Function
 

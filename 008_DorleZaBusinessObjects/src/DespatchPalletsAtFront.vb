@@ -604,9 +604,11 @@ Imports System.Runtime.Serialization
           For i As Integer = 0 To checkedValues.Length - 1
               Dim aId As Integer = CInt(checkedValues(i))
               ' Set Filter for record to check if it exists
-              .ClearFilterParameters()
+              SetCheckedListFilter(filterArgs, parentObjectTypeName, iParentId, aId)
               If RecordExists(filterArgs) = False Then
                   Me.AddNew()
+                  Me.DespatchId = .DespatchId
+                  Me.PalletId = .PalletId
                   Dim saveResult As IMethodResult = SaveRecord(False)
                   ' Stops at the first failed row. Rows saved before it stay saved unless the
                   ' owner of mDbTransaction rolls it back. SaveRecord(False) means no event is
@@ -618,7 +620,7 @@ Imports System.Runtime.Serialization
           For i As Integer = 0 To unCheckedValues.Length - 1
               Dim aId As Integer = CInt(unCheckedValues(i))
               ' Set Filter for record to check if it exists
-              .ClearFilterParameters()
+              SetCheckedListFilter(filterArgs, parentObjectTypeName, iParentId, aId)
               If RecordExists(filterArgs) Then
                   ' Set on this object and not reset here, so later deletes through this object
                   ' also run enforced.
@@ -634,6 +636,18 @@ Imports System.Runtime.Serialization
       Return New MethodResult(IMethodResult.MethodResultStatus.OK)
 
   End Function
+
+  Private Shared Sub SetCheckedListFilter(ByVal filterArgs As FilterArguments, ByVal parentObjectTypeName As String, ByVal parentId As Integer, ByVal childId As Integer)
+      ' The parent is matched through the property called 'parentObjectTypeName'Id.
+      filterArgs.ClearFilterParameters()
+      If String.Equals(parentObjectTypeName & "Id", DISPLAY_FIELDNAME, StringComparison.OrdinalIgnoreCase) Then
+          filterArgs.DespatchId("=") = parentId
+          filterArgs.PalletId("=") = childId
+      Else
+          filterArgs.DespatchId("=") = childId
+          filterArgs.PalletId("=") = parentId
+      End If
+  End Sub
 
 
   Public Overrides ReadOnly Property HasChanges() As Boolean
@@ -749,12 +763,12 @@ Imports System.Runtime.Serialization
 
       Dim Errors As New List(Of IValidateRecordResult)
 
-  If Me.DespatchId = 0 Then
+  If Me.DespatchId <= 0 Then
    Errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Despatch must be specified."))
     End If
 
 
-  If Me.PalletId = 0 Then
+  If Me.PalletId <= 0 Then
    Errors.Add(New ValidateRecordResult("PalletId", "Pallet must be specified."))
     End If
 
@@ -826,14 +840,14 @@ End Function
 
               myMethod = OpenRecord(value)
 
-              ' Are we ignoring the date or enforcing it
-               If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And _
-                  Me.EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.OK)
-
               If myMethod.Result <> IMethodResult.MethodResultStatus.OK Then
                   ' Record not found, therefore exit, otherwise continue to delete it.
                   Return myMethod
               End If
+
+              ' Are we ignoring the date or enforcing it
+               If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) AndAlso _
+                  Me.EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.OK)
 
 
       ' Check for FK Integrity from child objects
@@ -863,7 +877,7 @@ End Function
           ' We need to capture sqlException.Message for database operations here
           If TypeOf sqlException Is SqlException Then
 
-              If DirectCast(sqlException, SqlException).ErrorCode = -2146232060 Then
+              If DirectCast(sqlException, SqlException).Number = 547 Then
                   Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(sqlException.Message), sqlException)
               End If
 

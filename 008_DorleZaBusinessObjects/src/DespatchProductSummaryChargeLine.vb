@@ -606,8 +606,12 @@ Public Class DespatchProductSummaryChargeLine
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim checkedId As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .DespatchProductSummaryId = parentIdValue
+                        .DespatchProductSummaryChargeTypeId = checkedId
                         If Not RecordExists(filterArgs) Then
                             AddNew()
+                            DespatchProductSummaryId = parentIdValue
+                            DespatchProductSummaryChargeTypeId = checkedId
                             Dim saveResult As IMethodResult = SaveRecord(False)
                             If saveResult.Result <> IMethodResult.MethodResultStatus.Success Then
                                 Return saveResult
@@ -618,6 +622,8 @@ Public Class DespatchProductSummaryChargeLine
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .DespatchProductSummaryId = parentIdValue
+                        .DespatchProductSummaryChargeTypeId = unCheckedId
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -795,16 +801,16 @@ Public Class DespatchProductSummaryChargeLine
             Case Else
                 Try
                     result = OpenRecord(value)
+                    ' The open result is checked before the deleted-date shortcut below.
+                    If result.Result <> IMethodResult.MethodResultStatus.Success Then
+                        Return result
+                    End If
                     ' A record whose DeletedDate is earlier than the server's date counts as
                     ' already deleted, and the call returns Success without another write.
                     ' EnforceDelete overrides this. `And` evaluates both sides, so the server date
                     ' is always fetched.
                     If DateTime.Compare(DeletedDate, mSysArgs.GetServerDate(mDbTransaction)) < 0 And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
-                    End If
-                    ' The open result is checked only after the deleted-date shortcut above.
-                    If result.Result <> IMethodResult.MethodResultStatus.Success Then
-                        Return result
                     End If
 
                     ' Steps run in this order: delete check, children, the row itself, then audit
@@ -842,9 +848,9 @@ Public Class DespatchProductSummaryChargeLine
 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is reported through the foreign-key
+                    ' A SqlException with this Number is reported through the foreign-key
                     ' constraint message. Every other failure gets the generic delete message.
-                    If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Despatch Product Summary Charge Line' Record: " & ex.Message, ex)

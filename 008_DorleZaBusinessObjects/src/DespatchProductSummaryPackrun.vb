@@ -677,8 +677,12 @@ Imports System.Linq.Expressions
         For i As Integer = 0 To checkedValues.Length - 1
             Dim checkedId As Integer = CInt(checkedValues(i))
             f.ClearFilterParameters()
+            f.DespatchProductSummaryId = myParentId
+            f.PackrunId = checkedId
             If Not RecordExists(f) Then
                 AddNew()
+                DespatchProductSummaryId = myParentId
+                PackrunId = checkedId
                 Dim mR = SaveRecord(False)
                 If mR.Result <> IMethodResult.MethodResultStatus.Successful Then
                     Return mR
@@ -689,6 +693,8 @@ Imports System.Linq.Expressions
         For i As Integer = 0 To unCheckedValues.Length - 1
             Dim unCheckedId As Integer = CInt(unCheckedValues(i))
             f.ClearFilterParameters()
+            f.DespatchProductSummaryId = myParentId
+            f.PackrunId = unCheckedId
             If RecordExists(f) Then
                 EnforceDelete = True
                 Dim mR = DeleteRecordsByFilterArguments(f, True, True)
@@ -1138,12 +1144,12 @@ Imports System.Linq.Expressions
                 groupBy = ""
                 orderBySQL = ""
                 sSelect = "SELECT  " & DespatchProductSummaryPackrun.TABLE_NAME & ".DespatchProductSummaryPackrunId As [ID]" _
-                        & ", [dbo].[DespatchProductSummary]." _
+                        & ", [dbo].[DespatchProductSummary]." & DespatchProductSummary.DISPLAY_FIELDNAME _
                         & " AS [Despatch Product Summary]" _
                         & " FROM " & DespatchProductSummaryPackrun.TABLE_NAME _
                         & "  LEFT OUTER JOIN [dbo].[DespatchProductSummary] ON " _
                         & DespatchProductSummaryPackrun.TABLE_NAME & ".DespatchProductSummaryId = [dbo].[DespatchProductSummary].DespatchProductSummaryId"
-                orderBySQL = " ORDER BY dbo.DespatchProductSummary." _
+                orderBySQL = " ORDER BY dbo.DespatchProductSummary." & DespatchProductSummary.DISPLAY_FIELDNAME _
                         & " ASC"
             Case Else
                 Throw New NotImplementedException("filterArgs.OptionalStringArgument not supported.")

@@ -581,6 +581,7 @@ Public Class DespatchStatus
                     For j = 0 To unCheckedValues.Length - 1
                         Dim uncheckedValue As Integer = CInt(unCheckedValues(j))
                         .ClearFilterParameters()
+                        .Id("=") = uncheckedValue
                         If Me.RecordExists(filterArgs) Then
                             'Need to delete existing record
                             Me.EnforceDelete = True
@@ -809,7 +810,7 @@ Public Class DespatchStatus
                 Dim methodResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                     End If
                     methodResult.Result = IMethodResult.MethodResultStatus.OK
                 Else
@@ -826,15 +827,15 @@ Public Class DespatchStatus
                     'Open record to delete to ensure concur time stamp available
                     Dim methodResult As IMethodResult = OpenRecord(value)
 
+                    If methodResult.Result <> IMethodResult.MethodResultStatus.OK Then
+                        Return methodResult
+                    End If
+
                     'Only permit physical delete of record where deletedate has been exceeded
                     'ie, DO NOT PHYSICALY DELETE
                     If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         'not currently deleted, cannot delete!
                         Return New MethodResult(IMethodResult.MethodResultStatus.OK)
-                    End If
-
-                    If methodResult.Result <> IMethodResult.MethodResultStatus.OK Then
-                        Return methodResult
                     End If
 
                     'check business rules...
@@ -874,10 +875,10 @@ Public Class DespatchStatus
 
                 Catch ex As Exception
 
-                    ' A SqlException with this error code is reported through the core foreign-key
+                    ' A SqlException with this error number is reported through the core foreign-key
                     ' message builder, keeping the exception. Every other failure gets the generic
                     ' message with the exception text.
-                    If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
                         'Capture foreign key violiations and return a pwerful result set
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else

@@ -17,11 +17,11 @@ WHERE DespatchSundryCostId = @DespatchSundryCostId"
         Try
             Dim cmd As Common.DbCommand = db.GetSqlStringCommand(sql)
             db.AddInParameter(cmd, "DespatchSundryCostId", DbType.Object, costLineParentId)
-            ' A missing row gives False, and the Catch also gives False, so an error cannot be
-            ' told apart from a line that is not credited.
+            ' A missing row gives False, and the Catch passes any error on to the caller, so an
+            ' error can be told apart from a line that is not credited.
             Return ExecuteScalar(Of Boolean)(mSysArgs, mDbTransaction, cmd, False)
         Catch ex As Exception
-            Return False
+            Throw
         End Try
     End Function
 

@@ -470,7 +470,9 @@ Public Class DespatchSundryCost
                 sbDesc.Append(", ")
             End If
             sbDesc.Append(GlCode)
-
+            If sbDesc.Length > 0 Then
+                sbDesc.Append(", ")
+            End If
             sbDesc.Append(Despatch.DespatchRef.ToString())
             Return sbDesc.ToString()
         End Get
@@ -833,6 +835,7 @@ Public Class DespatchSundryCost
                     For intRow As Integer = 0 To unCheckedValues.Length - 1
                         key = unCheckedValues(intRow)
                         .ClearFilterParameters()
+                        .Id = key
                         If RecordExists(args) Then
                             EnforceDelete = True
                             Dim result As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)
@@ -1174,7 +1177,7 @@ Public Class DespatchSundryCost
                     iDeleteResult = New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch exception As Exception
-                    If TypeOf exception Is SqlClient.SqlException AndAlso CType(exception, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf exception Is SqlClient.SqlException AndAlso CType(exception, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(exception.Message), exception)
                     Else
                         Return New MethodResult("Error Deleting 'Despatch Sundry Cost' Record: " & exception.Message, exception)

@@ -110,8 +110,8 @@ Public Class DispatchPartPalletAllocationHelper
   ''' <summary>
   ''' Entries are grouped by pallet and despatch. Everything, including the order line rebuild,
   ''' runs in one transaction, and an exception returns an error result without a commit. An empty
-  ''' list writes no pallet transactions but still rebuilds the order lines. The cache is dropped
-  ''' on success and failure alike.
+  ''' list writes no pallet transactions but still rebuilds the order lines. Cached object events
+  ''' are committed after a successful commit and dropped on failure.
   ''' </summary>
   Public Function AllocatePallets(ByVal palletAllocationData As List(Of AllocationQuantity), ByVal unallocate As Boolean) As IMethodResult
     Dim transType As Integer = TransTypeIndex.DespatchAllocatePartPallet
@@ -141,6 +141,7 @@ Public Class DispatchPartPalletAllocationHelper
         ' new allocation records.
         UpdateOrderLines()
         Me._dbTrans.Commit()
+        _sysArgs.ObjectEvents.CacheObjectTypeCommit()
         con.Close()
       End Using
     Catch ex As Exception
@@ -437,7 +438,10 @@ Public Class DispatchPartPalletAllocationHelper
             Throw New Exception(res.ErrorMessage)
           End If
           If destinationPalletNumber <> String.Empty Then
-            pallet.OpenRecordByPalletNumber(destinationPalletNumber)
+            res = pallet.OpenRecordByPalletNumber(destinationPalletNumber)
+            If Not res.Result = IMethodResult.MethodResultStatus.Good Then
+              Throw New Exception(String.Format("Error opening pallet record - {0}", res.ErrorMessage))
+            End If
             destinationPalletId = pallet.ID
             ' A named destination pallet that is still Instore is treated as newly created for
             ' the despatch step.

@@ -495,6 +495,7 @@ Public Class DistinguishingMark
                     For ix As Integer = 0 To checkedValues.Length - 1
                         Dim childId As Integer = CType(checkedValues(ix), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = childId
                         If Not Me.RecordExists(fArgs) Then
                             Me.AddNew()
                             Dim result As IMethodResult = Me.SaveRecord(False)
@@ -506,6 +507,7 @@ Public Class DistinguishingMark
                     For ix As Integer = 0 To unCheckedValues.Length - 1
                         Dim childId As Integer = CType(unCheckedValues(ix), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = childId
                         If Me.RecordExists(fArgs) Then
                             Me.EnforceDelete = True
                             Dim result As IMethodResult = Me.DeleteRecordsByFilterArguments(fArgs, False, True)

@@ -479,6 +479,7 @@ Public Class DocType
                     For index = 0 To unCheckedValues.Length - 1
                         parentIdAsInt = CInt(unCheckedValues(index))
                         .ClearFilterParameters() 'Add filter parameters
+                        .Id("=") = parentIdAsInt
 
                         If RecordExists(filterArgs) = True Then
                             'Delete record if it is not required
@@ -759,7 +760,7 @@ Public Class DocType
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
                     If TypeOf ex Is SqlClient.SqlException Then
-                        If DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                             ' An attempt was made to insert, update or delete a row in a table, that some other table or tables are dependent upon the values in the row. 
                             Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If

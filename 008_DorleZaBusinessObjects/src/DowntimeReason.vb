@@ -583,6 +583,7 @@ Public Class DowntimeReason
                     For iLoop = 0 To unCheckedValues.Length - 1
                         iValue = CInt(unCheckedValues(iLoop))
                         .ClearFilterParameters()
+                        .Id("=") = iValue
                         If RecordExists(tempFilterArgs) Then
                             EnforceDelete = True
                             Dim methodResult As IMethodResult = DeleteRecordsByFilterArguments(tempFilterArgs, False, True)
@@ -820,7 +821,7 @@ Public Class DowntimeReason
                 Catch ex As Exception
                     ' Matching SQL errors are turned into the framework's foreign-key message. Any
                     ' other exception gets a generic message that includes ex.Message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = &H80131904 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Downtime Reason' Record: " & ex.Message, ex)

@@ -950,7 +950,7 @@ Public Class AccountingBranch
 
                         If TypeOf ex Is System.Data.SqlClient.SqlException Then
                             Dim sqlEx As System.Data.SqlClient.SqlException = DirectCast(ex, System.Data.SqlClient.SqlException)
-                            If sqlEx.ErrorCode = -2146232060 Then
+                            If sqlEx.Number = 547 Then
                                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                             End If
                         End If

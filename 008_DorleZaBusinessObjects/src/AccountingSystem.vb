@@ -674,7 +674,7 @@ Public Class AccountingSystem
                     Return New MethodResult(IMethodResult.MethodResultStatus.ENM_Success)
                 Catch excpt As Exception
                     If TypeOf excpt Is System.Data.SqlClient.SqlException Then
-                        If DirectCast(excpt, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then 'Foreign Key Constraint
+                        If DirectCast(excpt, System.Data.SqlClient.SqlException).Number = 547 Then 'Foreign Key Constraint
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(excpt.Message), excpt)
                         End If
                     End If

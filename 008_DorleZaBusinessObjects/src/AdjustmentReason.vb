@@ -727,7 +727,7 @@ Imports System.ComponentModel.DataAnnotations
             ' Only this SqlException error code is reported through the foreign key constraint
             ' message. Every other exception gets the generic text. Steps already done are not
             ' undone here.
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Adjustment Reason' Record: " & ex.Message, ex)

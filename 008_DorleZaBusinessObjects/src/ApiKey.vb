@@ -656,9 +656,9 @@ Public Class ApiKey
         Catch ex As Exception
             If TypeOf ex Is SqlClient.SqlException Then
                 Dim m_sql = CType(ex, SqlClient.SqlException)
-                ' A SqlException with this ErrorCode gets the foreign-key message. Every other
+                ' A SqlException with this Number gets the foreign-key message. Every other
                 ' exception gets the generic text with ex.Message.
-                If m_sql.ErrorCode = -2146232060 Then
+                If m_sql.Number = 547 Then
                     Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

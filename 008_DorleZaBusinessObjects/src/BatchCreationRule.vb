@@ -867,10 +867,10 @@ Public Class BatchCreationRule
                     End If
 
                 Catch ex As System.Exception
-                    ' SqlExceptions with this ErrorCode get the foreign-key message built by
+                    ' SqlExceptions with this Number get the foreign-key message built by
                     ' CoreApplication. Every other exception gets the generic text with its
                     ' own message.
-                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         datMethodResult = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 
                     Else

@@ -1067,9 +1067,9 @@ Public Class BatchMarket
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
                     If TypeOf ex Is SqlException Then
-                        ' Only this ErrorCode value is turned into the foreign-key constraint
+                        ' Only this Number value is turned into the foreign-key constraint
                         ' message. Every other exception falls through to the generic message.
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -1004,10 +1004,10 @@ Public Class BinCardPrintJob
                     ret = New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is reported through the foreign-key
+                    ' A SqlException with this Number is reported through the foreign-key
                     ' constraint message. Any other exception gets the general delete message.
                     If TypeOf ex Is SqlClient.SqlException Then
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -738,9 +738,9 @@ Public Class BrandToCustomerGroup
             End If
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch Ex As Exception
-            ' Only a SqlException with this exact ErrorCode is turned into a foreign-key
+            ' Only a SqlException with this exact Number is turned into a foreign-key
             ' message. Every other exception gets the generic text below.
-            If TypeOf Ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(Ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf Ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(Ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(Ex.Message), Ex)
             End If
             Return New MethodResult("Error Deleting 'Brand To Customer Group' Record: " & Ex.Message, Ex)

@@ -857,10 +857,10 @@ Imports Torvovia.Interfaces
                     End If
 
                 Catch ex As Exception
-                    ' Only SqlExceptions with this ErrorCode get the foreign-key wording from
+                    ' Only SqlExceptions with this Number get the foreign-key wording from
                     ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the
                     ' generic message with ex.Message.
-                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

@@ -752,10 +752,10 @@ Public Class CharacteristicType
 
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
-            ' A SqlException with this ErrorCode is reported with the foreign-key constraint
+            ' A SqlException with this Number is reported with the foreign-key constraint
             ' message, keeping the exception attached. Any other failure gets the generic delete
             ' message.
-            If (TypeOf (ex) Is SqlClient.SqlException) AndAlso (CType(ex, SqlClient.SqlException).ErrorCode = -2146232060) Then
+            If (TypeOf (ex) Is SqlClient.SqlException) AndAlso (CType(ex, SqlClient.SqlException).Number = 547) Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             mResult = New MethodResult("Error Deleting 'Characteristic Type' Record: " & ex.Message, ex)

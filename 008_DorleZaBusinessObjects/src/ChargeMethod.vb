@@ -1041,7 +1041,7 @@ Public Class ChargeMethod
 
                     Catch ex As Exception
                         If TypeOf ex Is SqlException Then
-                            If DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                            If DirectCast(ex, SqlException).Number = 547 Then
                                 'Foreign Key Violation
                                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                             End If

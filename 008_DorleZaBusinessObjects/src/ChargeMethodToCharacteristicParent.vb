@@ -746,12 +746,12 @@ Public Class ChargeMethodToCharacteristicParent
                     End If
                     Return (New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK))
                 Catch ex As Exception
-                    ' Only a SqlException with this ErrorCode gets the foreign-key message. Every
+                    ' Only a SqlException with this Number gets the foreign-key message. Every
                     ' other failure, SQL or not, gets the generic delete message. Both are
                     ' returned as results, not thrown.
                     If TypeOf (ex) Is SqlClient.SqlException Then
                         'Check for FOREIGN KEY constraint violation
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return (New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex))
                         End If
                     End If

@@ -768,7 +768,7 @@ Public Class CommsMethod
           Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
         Catch ex As Exception
-          If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+          If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           End If
 

@@ -697,9 +697,9 @@ Public Class CostAnalysisType
                     End If
 
                 Catch ex As Exception
-                    ' SqlExceptions with this ErrorCode get the foreign-key message. All other
+                    ' SqlExceptions with this Number get the foreign-key message. All other
                     ' errors are wrapped with the record type name.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Cost Analysis Type' Record: " & ex.Message, ex)

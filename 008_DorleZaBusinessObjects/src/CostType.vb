@@ -1136,9 +1136,9 @@ Public Class CostType
 
                 Catch ex As Exception
 
-                    ' A SqlException with this ErrorCode gets the foreign-key constraint
+                    ' A SqlException with this Number gets the foreign-key constraint
                     ' message. Any other failure, SQL or not, falls to the generic text below.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
 
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         '                                               Perhaps later pick off the constraint names one by one to get a better error message from the ex.Message Inner Exception.

@@ -865,7 +865,7 @@ Partial Public Class CreditLimit
           Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
         Catch ex As Exception
-          If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+          If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           Else
             Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

@@ -1136,7 +1136,7 @@ Partial Public Class CreditNote
 					' This SqlException error code is reported with the foreign-key constraint
 					' message. Any other failure reports the raw message.
 					If TypeOf (ex) Is SqlClient.SqlException Then
-						If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+						If CType(ex, SqlClient.SqlException).Number = 547 Then
 							Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 						End If
 					End If

@@ -770,11 +770,11 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                     sprocesscosts.QueueCreditNotePalletLines({CreditNoteId})
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' Only an SqlException with this ErrorCode gets the foreign-key wording
+                    ' Only an SqlException with this Number gets the foreign-key wording
                     ' from CreateForeignKeyConstraintErrorMessage. Every other failure is
                     ' returned with the generic delete message.
                     If TypeOf ex Is SqlClient.SqlException Then
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

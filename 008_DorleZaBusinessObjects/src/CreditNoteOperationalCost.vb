@@ -941,10 +941,10 @@ Public Class CreditNoteOperationalCost
             If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
             mr = New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
-            ' SqlExceptions with this ErrorCode get the foreign-key message built by
+            ' SqlExceptions with this Number get the foreign-key message built by
             ' CreateForeignKeyConstraintErrorMessage. Every other failure returns the raw
             ' exception text.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             mr = New Torvovia.Core.MethodResult("Error Deleting 'Credit Note Operational Cost' Record: " & ex.Message, ex)

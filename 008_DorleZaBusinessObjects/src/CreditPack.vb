@@ -855,11 +855,11 @@ Public Class CreditPack
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
                 Catch E As Exception
-                    ' A SqlException with this ErrorCode gets its message rebuilt by
+                    ' A SqlException with this Number gets its message rebuilt by
                     ' CreateForeignKeyConstraintErrorMessage. Every other failure gets the generic
                     ' text with the raw message.
                     If TypeOf E Is SqlClient.SqlException Then
-                        If CType(E, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(E, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(E.Message), E)
                         End If
                     End If

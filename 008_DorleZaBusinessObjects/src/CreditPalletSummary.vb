@@ -810,7 +810,7 @@ Public Overrides Function DeleteRecord(value As Object, broadCastEvents As Boole
 			' SQL errors with this code are turned into a foreign key message by
 			' CreateForeignKeyConstraintErrorMessage. Every other error returns its raw
 			' message.
-			If DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+			If DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
 				Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 			End If
 		End If

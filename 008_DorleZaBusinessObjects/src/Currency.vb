@@ -1175,7 +1175,7 @@ Public Class Currency
 
                     ' Handle Referential integrity error!
                     '
-                    If TypeOf myException Is SqlException AndAlso CType(myException, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf myException Is SqlException AndAlso CType(myException, SqlException).Number = 547 Then
 
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(myException.Message), myException)
 

@@ -869,7 +869,7 @@ Imports System.Reflection
                 Catch ex As Exception
 
                     ' For a Foreign Key Constraint, return a message
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Currency Rate' Record: " & ex.Message, ex)

@@ -614,11 +614,11 @@ Public Class CustomFileFormatFileType
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
-            ' A SqlException whose ErrorCode equals this value gets its text from
+            ' A SqlException whose Number equals this value gets its text from
             ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the generic
             ' message below.
             If TypeOf ex Is SqlClient.SqlException Then
-                If CType(ex, SqlClient.SqlException).ErrorCode = CType(-2146232060, Int32) Then
+                If CType(ex, SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -645,7 +645,7 @@ Public Class CustomFileFormatMappingGroupType
                     ' A SqlException carrying this error code is reported through the
                     ' foreign-key constraint message builder; any other exception gets a
                     ' generic message with the exception attached.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Custom File Format Mapping Group Type' Record: " & ex.Message, ex)

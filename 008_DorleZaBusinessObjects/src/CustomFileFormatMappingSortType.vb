@@ -666,10 +666,10 @@ Public Class CustomFileFormatMappingSortType : Inherits BaseBusinessClass
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' Only SqlExceptions with this ErrorCode get the
+                    ' Only SqlExceptions with this Number get the
                     ' CreateForeignKeyConstraintErrorMessage text. Everything else gets the
                     ' generic message with ex.Message appended.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Custom File Format Mapping Sort Type' Record: " & ex.Message, ex)

@@ -946,12 +946,12 @@ Public Class CustomerGroupProductDefinition
           End If
           Return New MethodResult(MethodResultStatus.OK)
         Catch ex As Exception
-          ' A SqlException with this ErrorCode gets a foreign-key style message from
+          ' A SqlException with this Number gets a foreign-key style message from
           ' CreateForeignKeyConstraintErrorMessage. Any other exception gets the generic message
           ' below.
           If (TypeOf (ex) Is SqlException) Then
             Dim szException As SqlException = CType(ex, SqlException)
-            If (szException.ErrorCode = -2146232060) Then
+            If (szException.Number = 547) Then
               sqlMsg = New MethodResult(
                 CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
               Return sqlMsg

@@ -758,7 +758,7 @@ Public Class CustomerMobileProduct
 
                     Return New MethodResult(MethodResultStatus.Success)
 
-                Catch ex As SqlClient.SqlException When ex.ErrorCode = -2146232060
+                Catch ex As SqlClient.SqlException When ex.Number = 547
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 Catch e As Exception
                     Return New MethodResult("Error Deleting 'Customer Mobile Product' Record: " & e.Message, e)

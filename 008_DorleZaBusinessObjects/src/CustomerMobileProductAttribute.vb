@@ -1320,10 +1320,10 @@ Public Class CustomerMobileProductAttribute
           result = New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK)
 
         Catch ex As Exception
-          ' A SqlException with this ErrorCode is turned into the foreign-key message built by
+          ' A SqlException with this Number is turned into the foreign-key message built by
           ' CoreApplication. All other exceptions are wrapped with ClassNameToText.
           If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).
-              ErrorCode = -2146232060 Then
+              Number = 547 Then
             Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           Else
             result = New Torvovia.Core.MethodResult(

@@ -924,10 +924,10 @@ Public Class CustomerPackagingMaterialSummary
 
 
                 Catch ex As Exception
-                    ' A SqlException whose ErrorCode equals this value gets its message reworded
+                    ' A SqlException whose Number equals this value gets its message reworded
                     ' by CreateForeignKeyConstraintErrorMessage. Every other exception is returned
                     ' with its raw message, so no exception leaves this method.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = &H80131904 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult(String.Concat("Error Deleting 'Customer Packaging Material Summary' Record: ", ex.Message), ex)

@@ -1383,11 +1383,11 @@ Public Class CustomerPlanLine
                         End With
                     End If
                 Catch ex As Exception
-                    ' Only SqlExceptions with this ErrorCode get the message built by
+                    ' Only SqlExceptions with this Number get the message built by
                     ' CoreApplication.CreateForeignKeyConstraintErrorMessage. Every other
                     ' exception gets the generic text below, with the exception attached.
                     If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso
-                       DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                       DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(
                             CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If

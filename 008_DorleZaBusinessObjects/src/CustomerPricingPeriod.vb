@@ -667,10 +667,10 @@ Public Class CustomerPricingPeriod
             Return New MethodResult(IMethodResult.MethodResultStatus.OK)
         Catch ex As Exception
             If TypeOf ex Is SqlClient.SqlException Then
-                ' A SqlException with this ErrorCode is reported through
+                ' A SqlException with this Number is reported through
                 ' CreateForeignKeyConstraintErrorMessage. Any other exception returns its own
                 ' message.
-                If DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
+                If DirectCast(ex, SqlClient.SqlException).Number = 547 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Customer Pricing Period' Record: " & ex.Message, ex)
         End Try

@@ -697,9 +697,9 @@ Public Class DateType
 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
-                    ' Exceptions with this SqlException ErrorCode get the foreign-key message; all
+                    ' Exceptions with this SqlException Number get the foreign-key message; all
                     ' other failures are reported with their raw message.
-                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Date Type' Record: " & ex.Message, ex)

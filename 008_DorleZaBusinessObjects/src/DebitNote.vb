@@ -1053,7 +1053,7 @@ Partial Public Class DebitNote
 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
-                Catch sqlex As SqlClient.SqlException When sqlex.ErrorCode = -2146232060
+                Catch sqlex As SqlClient.SqlException When sqlex.Number = 547
                     'This record or it's dependancies has been created in the Db but has not been loaded into the BOM
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(sqlex.Message), sqlex)
                 Catch ex As Exception

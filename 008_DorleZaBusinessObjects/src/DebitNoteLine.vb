@@ -815,7 +815,7 @@ Public Class DebitNoteLine
         Catch myException As Exception
             If TypeOf myException Is SqlClient.SqlException Then
                 ' lets check if this error is due to a foreign key constraint being breached ...
-                If CType(myException, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(myException, SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(myException.Message), myException)
                 End If
             End If

@@ -858,7 +858,7 @@ Public Property DeletedDate() As Date
             Return (New MethodResult(IMethodResult.MethodResultStatus.Successful))
 
         Catch ex As Exception
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = (-2146232060) Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return (New MethodResult("Error Deleting 'Delivery Days To Region' Record: " & ex.Message, ex))

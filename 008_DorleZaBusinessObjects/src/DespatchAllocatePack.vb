@@ -920,7 +920,7 @@ Public Class DespatchAllocatePack
     Catch ex As Exception
            ' A SqlException with this error code gets the shared foreign-key message. Any other
            ' exception keeps its own message in the result, and nothing escapes as an exception.
-           If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+           If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                'Foreign key constraint violated
                Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
            Else

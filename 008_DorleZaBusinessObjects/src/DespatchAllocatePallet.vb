@@ -724,10 +724,10 @@ Required(ErrorMessage:="Pallet is required"), _
                     Return New MethodResult(IMethodResult.MethodResultStatus.OK)
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is reworded through
+                    ' A SqlException with this Number is reworded through
                     ' CreateForeignKeyConstraintErrorMessage. Any other failure gets the generic
                     ' message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

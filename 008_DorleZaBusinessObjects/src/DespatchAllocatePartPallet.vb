@@ -1069,10 +1069,10 @@ Public Class DespatchAllocatePartPallet
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' Only a SqlException carrying this ErrorCode is reported through the
+                    ' Only a SqlException carrying this Number is reported through the
                     ' foreign-key constraint message. Every other failure gets the generic delete
                     ' message with its own text.
-                    If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Despatch Allocate Part Pallet' Record: " & ex.Message, ex)

@@ -847,9 +847,9 @@ Public Class [DespatchDocument]
      Return New MethodResult(IMethodResult.MethodResultStatus.Succeeded)
 
     Catch ex As Exception
-     ' A SqlException with this ErrorCode is reported through the foreign key constraint message.
+     ' A SqlException with this Number is reported through the foreign key constraint message.
      ' Any other exception gets the generic message with ex.Message appended.
-     If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+     If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
       Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
      Else
       Return New MethodResult("Error Deleting 'Despatch Document' Record: " & ex.Message, ex)

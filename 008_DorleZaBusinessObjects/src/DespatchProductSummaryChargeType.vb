@@ -837,7 +837,7 @@ Public Overrides Overloads Function DeleteRecord(value As Object, broadCastEvent
   Catch ex As Exception
     ' SQL errors with this code get the foreign-key constraint message built from the server
     ' text. Any other exception gets the generic delete message.
-    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
       Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
     End If
     Return New MethodResult("Error Deleting 'Despatch Product Summary Charge Type' Record: " & ex.Message, ex)

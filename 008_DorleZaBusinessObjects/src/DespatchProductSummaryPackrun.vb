@@ -909,9 +909,9 @@ Imports System.Linq.Expressions
             ' Everything else gets the generic message below.
             If TypeOf ex Is SqlClient.SqlException Then
                 'ms-help://MS.MSSQLSVR.v9.en/mssql9/html/7bd3c3ba-e9b3-4151-b435-a080f44025cd.htm
-                ' ReferenceError -2146232060 when system deleting records that are constrained by foreign key
+                ' ReferenceError 547 when system deleting records that are constrained by foreign key
                 Dim sEx As SqlClient.SqlException = CType(ex, SqlClient.SqlException)
-                If sEx.ErrorCode = -2146232060 Then
+                If sEx.Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -700,7 +700,7 @@ Public Class DespatchProductSummaryType
                     Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK)
                 Catch ex As Exception
                     Dim sqlEx As System.Data.SqlClient.SqlException = TryCast(ex, System.Data.SqlClient.SqlException)
-                    If sqlEx IsNot Nothing AndAlso sqlEx.ErrorCode = -2146232060 Then  'ForeignKey violation
+                    If sqlEx IsNot Nothing AndAlso sqlEx.Number = 547 Then  'ForeignKey violation
                         Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New Torvovia.Core.MethodResult("Error Deleting 'Despatch Product Summary Type' Record: " & ex.Message, ex)

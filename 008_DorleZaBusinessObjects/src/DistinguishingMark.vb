@@ -736,10 +736,10 @@ Public Class DistinguishingMark
                     Return New MethodResult(IMethodResult.MethodResultStatus.Succeeded)
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is reported through the foreign-key
+                    ' A SqlException with this Number is reported through the foreign-key
                     ' message builder. Any other failure returns its own message wrapped with the
                     ' exception.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Distinguishing Mark' Record: " & ex.Message, ex)

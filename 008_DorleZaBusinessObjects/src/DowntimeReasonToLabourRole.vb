@@ -702,9 +702,9 @@ Public Class DowntimeReasonToLabourRole
             End If
             Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
-            ' A SqlException with this ErrorCode is reported through the shared foreign-key
+            ' A SqlException with this Number is reported through the shared foreign-key
             ' message builder. Any other exception gets the generic text plus its own message.
-            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                 Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             

@@ -835,10 +835,10 @@ Public Class Driver
                     End If
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch sqEx As SqlClient.SqlException
-                    ' Only this exact ErrorCode gets the message built by
+                    ' Only this exact Number gets the message built by
                     ' CreateForeignKeyConstraintErrorMessage. Every other SQL error gets the
                     ' generic delete message.
-                    If sqEx.ErrorCode = -2146232060 Then
+                    If sqEx.Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(sqEx.Message), sqEx)
                     Else
                         Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & sqEx.Message, sqEx)

@@ -1008,10 +1008,10 @@ RadListFilter(True, 0)>
                     Return New MethodResult(IMethodResult.MethodResultStatus.OK)
                 Catch ex As Exception
                     If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                        ' An SqlException with this ErrorCode gets the foreign-key wording
+                        ' An SqlException with this Number gets the foreign-key wording
                         ' from CoreApplication. Every other exception gets the generic message
                         ' with ex.Message.
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

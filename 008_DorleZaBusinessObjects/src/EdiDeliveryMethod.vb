@@ -993,8 +993,8 @@ Public Class EdiDeliveryMethod
 			Return New MethodResult(MethodResultStatus.Success)
 
 		Catch ex As Exception
-			If (TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060) Then
-				' A SqlException with this ErrorCode has its message reworded by
+			If (TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547) Then
+				' A SqlException with this Number has its message reworded by
 				' CreateForeignKeyConstraintErrorMessage. Other exceptions keep their raw message.
 				Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 			Else

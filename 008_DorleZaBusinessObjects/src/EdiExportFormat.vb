@@ -868,7 +868,7 @@ Public Class EdiExportFormat
 
 				Catch ex As Exception
 					If TypeOf ex Is SqlClient.SqlException AndAlso
-							CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+							CType(ex, SqlClient.SqlException).Number = 547 Then
 
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					Else

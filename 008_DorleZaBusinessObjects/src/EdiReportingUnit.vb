@@ -701,7 +701,7 @@ Public Class EdiReportingUnit
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
             ' failure
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Edi Reporting Unit' Record: " & ex.Message, ex)

@@ -791,7 +791,7 @@ Public Class EmptyContainerAccount
 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As SqlClient.SqlException
-                    If ex.ErrorCode = -2146232060 Then '-2146232060 = numeric foreign key violation
+                    If ex.Number = 547 Then '547 = foreign key violation
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Empty Container Account' Record: " & ex.Message, ex)

@@ -944,7 +944,7 @@ Public Class EmptyContainerBalance
 
                     ' Only a SqlException carrying this error code gets the foreign-key message.
                     ' Every other failure returns the generic message with the exception attached.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         'There is a foreign key constraint violated - return warning and not just a generic error
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage((ex.Message)), ex)
                     Else

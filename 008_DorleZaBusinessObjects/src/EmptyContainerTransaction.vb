@@ -1120,10 +1120,10 @@ Public Class EmptyContainerTransaction
 			If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.reDelete, value)
 			Return New MethodResult(MethodResultStatus.Successful)
 		Catch ex As Exception
-			' Only a SqlException with this particular ErrorCode gets the foreign-key wording.
+			' Only a SqlException with this particular Number gets the foreign-key wording.
 			' Every other failure gets the generic delete message.
 			If TypeOf ex Is SqlClient.SqlException Then
-				If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+				If CType(ex, SqlClient.SqlException).Number = 547 Then
 					Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 				End If
 			End If

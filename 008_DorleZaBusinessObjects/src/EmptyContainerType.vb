@@ -1056,8 +1056,8 @@ Public Class EmptyContainerType
 
         Catch Ex As Exception
             'check for foreign key exception on deleting 
-            If TypeOf Ex Is SqlException AndAlso DirectCast(Ex, SqlException).ErrorCode = -2146232060 Then
-                ' Only a SqlException with this ErrorCode gets the message from
+            If TypeOf Ex Is SqlException AndAlso DirectCast(Ex, SqlException).Number = 547 Then
+                ' Only a SqlException with this Number gets the message from
                 ' CreateForeignKeyConstraintErrorMessage. Every other failure is reported with
                 ' the generic text plus the exception message.
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(Ex.Message), Ex)

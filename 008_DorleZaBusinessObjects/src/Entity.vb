@@ -1199,10 +1199,10 @@ Public Class Entity
 
                 Catch ex As Exception
                     If TypeOf (ex) Is SqlClient.SqlException Then
-                        ' SqlExceptions with this ErrorCode get their message rebuilt by
+                        ' SqlExceptions with this Number get their message rebuilt by
                         ' CreateForeignKeyConstraintErrorMessage. Any other failure returns
                         ' the raw exception message, prefixed.
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

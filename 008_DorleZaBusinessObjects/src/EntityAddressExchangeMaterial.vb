@@ -829,10 +829,10 @@ Public Class EntityAddressExchangeMaterial
 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is reported through CoreApplication's
+                    ' A SqlException with this Number is reported through CoreApplication's
                     ' foreign-key message builder. Any other exception is wrapped with the class
                     ' name.
-                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         ' Collate the coloumn name and table name.
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else

@@ -687,7 +687,7 @@ Public Class EntityAddressType : Inherits BaseBusinessClass : Implements IFileIm
             Return New MethodResult(MethodResultStatus.Success)
         Catch ex As Exception
             If TypeOf (ex) Is System.Data.SqlClient.SqlException Then
-                If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

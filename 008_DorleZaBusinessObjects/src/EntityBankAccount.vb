@@ -1139,10 +1139,10 @@ Public Class EntityBankAccount
             If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
           Catch ex As Exception
-            ' A SqlException with this ErrorCode gets the foreign-key-constraint message from
+            ' A SqlException with this Number gets the foreign-key-constraint message from
             ' CoreApplication. Any other failure gets the generic text, with the exception
             ' attached.
-            If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
               Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Entity Bank Account' Record: " & ex.Message, ex)

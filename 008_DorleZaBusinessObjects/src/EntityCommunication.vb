@@ -1268,8 +1268,8 @@ Public Class EntityCommunication
                         'It always returns 50000 for that Exception. I believe any RAISE ERROR
                         'number 50000 or higher will cause this error. So we should only rely
                         'on the standard SQL Server and ODBC errors being reported. Therefore
-                        ' I match based on the Sql Server ErrorCode returned for the exception.
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = &H80131904 Then
+                        ' I match based on the Sql Server Number returned for the exception.
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -885,11 +885,11 @@ Public Class EntityCommunicationType
 
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
         Catch ex As Exception
-            ' SQL errors with this specific ErrorCode are reported through the foreign-key
+            ' SQL errors with this specific Number are reported through the foreign-key
             ' constraint message. All other failures get the generic message below.
             If TypeOf ex Is SqlClient.SqlException Then
                 Dim sqlEx As SqlClient.SqlException = CType(ex, SqlClient.SqlException)
-                If sqlEx.ErrorCode = -2146232060 Then
+                If sqlEx.Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -1007,11 +1007,11 @@ Public Class EntityDocumentEmailAddress : Inherits Torvovia.Core.BaseBusinessCla
                        Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
                    Catch ex As Exception
-                       ' SqlExceptions with this ErrorCode are reworded by
+                       ' SqlExceptions with this Number are reworded by
                        ' CreateForeignKeyConstraintErrorMessage. Every other failure gets the
                        ' generic text below.
                        If TypeOf (ex) Is SqlException Then
-                           If DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                           If DirectCast(ex, SqlException).Number = 547 Then
                                Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                            End If
                        End If

@@ -681,7 +681,7 @@ Partial Public Class EntityType
         Catch ex As Exception
             ' A SqlException with this error code is turned into a foreign-key message for the
             ' user. Every other failure is reported with the raw exception message.
-            If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 
             Else

@@ -606,10 +606,10 @@ Public Class ExternalPackScan
                   Return New MethodResult(IMethodResult.MethodResultStatus.Good)
                Catch ex As Exception
                   If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                     ' ErrorCode is the HRESULT of the exception, not the SQL Server error
-                     ' number. Matching exceptions are reported with the foreign key constraint
+                     ' Number is the SQL Server error number, 547 for a constraint conflict.
+                     ' Matching exceptions are reported with the foreign key constraint
                      ' message.
-                     If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                     If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                      End If
                   End If

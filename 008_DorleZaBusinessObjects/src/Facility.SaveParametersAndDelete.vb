@@ -227,7 +227,7 @@ Partial Public Class Facility
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
             If TypeOf ex Is SqlClient.SqlException Then
-                If CType(ex, SqlClient.SqlException).ErrorCode = &H80131904 Then
+                If CType(ex, SqlClient.SqlException).Number = 547 Then
                     ' FK Violation
                     Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If

@@ -1239,9 +1239,9 @@ Public Class FacilityDaysToArrive
                         Return New MethodResult(MethodResultStatus.Success)
 
                     Catch ex As Exception
-                        ' Only a SqlException with exactly this ErrorCode gets the foreign-key
+                        ' Only a SqlException with exactly this Number gets the foreign-key
                         ' wording. Every other exception falls through to the generic message.
-                        If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                         Return New MethodResult("Error Deleting 'Facility Days To Arrive' Record: " & ex.Message, ex)

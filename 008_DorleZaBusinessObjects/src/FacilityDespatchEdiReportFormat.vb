@@ -655,7 +655,7 @@ Public Class FacilityDespatchEdiReportFormat
         Catch ex As Exception
             'typical error messaage thrown here is (from exception k property)
             'The DELETE statement conflicted with the REFERENCE constraint "FK_InvoiceSend_EmailContact". The conflict occurred in database "fpmp", table "dbo.InvoiceSend", column 'EmailContactId'.
-            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult(String.Concat("Error Deleting '", ClassNameToText, "' Record: ", ex.Message), ex)

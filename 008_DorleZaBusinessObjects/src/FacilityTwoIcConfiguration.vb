@@ -901,7 +901,7 @@ Public Class FacilityTwoIcConfiguration
 
                 Catch ex As Exception
                     If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso
-                        CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Facility Two Ic Configuration' Record: " & ex.Message, ex)

@@ -862,9 +862,9 @@ Public Class FacilityType
 
                 Catch ex As Exception
 
-                    ' Only SqlExceptions with this ErrorCode get the foreign-key wording from
+                    ' Only SqlExceptions with this Number get the foreign-key wording from
                     ' CoreApplication. Every other failure gets the generic delete message.
-                    If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult(String.Concat("Error Deleting '", "Facility Type", "' Record: ", ex.Message), ex)

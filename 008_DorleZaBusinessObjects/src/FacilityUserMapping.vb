@@ -629,9 +629,9 @@ SaveRecordDbCommandCreateAddParameters(myDb, myDbCommand, bIsInsert)
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value) ' I changed this from Me.ID. as I want the one done when Open errors out to be broadcast - wiill test whether I get an infinite loop.
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is reported through the application's
+                    ' A SqlException with this Number is reported through the application's
                     ' foreign key message instead of the raw database text.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

@@ -886,7 +886,7 @@ Public Class FairTradeRate
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
         Catch ex As Exception
             If TypeOf ex Is SqlException Then
-                If CType(ex, SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, SqlException).Number = 547 Then
                     ' For this error code, a readable foreign-key message from CoreApplication
                     ' is returned instead of the raw SQL text.
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)

@@ -671,7 +671,7 @@ Imports System.Data.Common
 
                     result = New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         result = New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         result = New MethodResult("Error Deleting 'Field Pack Quality' Record: " & ex.Message, ex)

@@ -1356,7 +1356,7 @@ Public Class FileObjectType
                     ' ************************************************
                     If TypeOf Exp Is SqlClient.SqlException Then
                         With CType(Exp, SqlClient.SqlException)
-                            If .ErrorCode = -2146232060 Then
+                            If .Number = 547 Then
                                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(Exp.Message), Exp)
                             End If
                         End With

@@ -962,7 +962,7 @@ Public Class FixedLabelTemplate
 					Return New MethodResult(MethodResultStatus.Successful)
 
 				Catch ex As Exception
-                       If (TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060) Then
+                       If (TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547) Then
                            oResult = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                            Return oResult
                        End If

@@ -894,10 +894,10 @@ Public Class FreightCharge
             Result = New MethodResult(MethodResultStatus.Success)
 
         Catch Ex As Exception
-            ' An SqlException with this ErrorCode gets a message built by
+            ' An SqlException with this Number gets a message built by
             ' CreateForeignKeyConstraintErrorMessage. Every other exception becomes a generic
             ' delete error.
-            If TypeOf Ex Is SqlClient.SqlException AndAlso CType(Ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf Ex Is SqlClient.SqlException AndAlso CType(Ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(Ex.Message), Ex)
             Else
                 Result = New MethodResult("Error Deleting 'Freight Charge' Record: " & Ex.Message, Ex)

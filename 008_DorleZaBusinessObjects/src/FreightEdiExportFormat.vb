@@ -843,7 +843,7 @@
 		Catch ex As Exception
 			' A SQL exception with this error code is reported through the foreign-key constraint
 			' message. Any other exception gets the generic delete error.
-			If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+			If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
 				Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 			End If
 			Return New Torvovia.Core.MethodResult("Error Deleting 'Freight Edi Export Format' Record: " & ex.Message, ex)

@@ -760,10 +760,10 @@ Imports System.Runtime.Serialization
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
                     If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                        ' SqlExceptions with this ErrorCode are reported through
+                        ' SqlExceptions with this Number are reported through
                         ' CreateForeignKeyConstraintErrorMessage. All other errors fall through to
                         ' the generic message below.
-                        If DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             '"DELETE statement conflicted with the REFERENCE constraint"
                             Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If

@@ -1419,10 +1419,10 @@ Public Class FreightLeg
 
         Catch ex As Exception
             If TypeOf ex Is SqlClient.SqlException Then
-                ' A SqlException with this ErrorCode is reported through
+                ' A SqlException with this Number is reported through
                 ' CreateForeignKeyConstraintErrorMessage. Every other failure gets the generic
                 ' "Error Deleting" text.
-                If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 Else
                     Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

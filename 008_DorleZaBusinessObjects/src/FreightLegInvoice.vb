@@ -968,7 +968,7 @@ Public Class FreightLegInvoice
 					' This SqlException error code is turned into the foreign-key constraint
 					' message from CoreApplication. Every other failure gets the generic delete
 					' message.
-					If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+					If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					Else
 						Return New MethodResult("Error Deleting 'Freight Leg Invoice' Record: " & ex.Message, ex)

@@ -888,10 +888,10 @@ Public Class FreightLegTemplate
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
                     If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                        ' A SqlException with this ErrorCode is reported through
+                        ' A SqlException with this Number is reported through
                         ' CoreApplication's foreign key message; any other exception gets the
                         ' generic text followed by its own message.
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = &H80131904 Then
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -782,7 +782,7 @@ Public Class FreightLegTemplateSet
         Catch errDeleting As Exception
             '    Evaluate the specific exception and send the user friendly message if primary key exists
             If TypeOf errDeleting Is SqlClient.SqlException Then
-                If CType(errDeleting, Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(errDeleting, Data.SqlClient.SqlException).Number = 547 Then
                     Return New Core.MethodResult(Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(errDeleting.Message), errDeleting)
                 End If
             End If

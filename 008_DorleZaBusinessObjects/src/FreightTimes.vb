@@ -802,10 +802,10 @@ Imports DorleZa.FreshPlatformApiCommunication.FreshPlatformApiEnums
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
                     If TypeOf (ex) Is SqlClient.SqlException Then
-                        ' An SqlException with this ErrorCode gets the message built by
+                        ' An SqlException with this Number gets the message built by
                         ' CreateForeignKeyConstraintErrorMessage; every other failure gets the
                         ' generic message with ex.Message appended.
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(Torvovia.Core.CoreApplication _
                              .CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If

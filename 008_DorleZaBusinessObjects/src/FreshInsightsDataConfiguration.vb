@@ -1110,7 +1110,7 @@ Public Class FreshInsightsDataConfiguration
 
                 Catch ex As Exception
 
-                    If TypeOf (ex) Is SqlException AndAlso (CType(ex, SqlException)).ErrorCode = &H80131904 Then
+                    If TypeOf (ex) Is SqlException AndAlso (CType(ex, SqlException)).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Fresh Insights Data Configuration' Record: " & ex.Message, ex)

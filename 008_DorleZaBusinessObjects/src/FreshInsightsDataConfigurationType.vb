@@ -720,9 +720,9 @@ Public Class FreshInsightsDataConfigurationType
 
         Catch Ex As Exception
 
-            ' Only a SqlException with this exact ErrorCode gets the foreign-key message. Any
+            ' Only a SqlException with this exact Number gets the foreign-key message. Any
             ' other exception is reported with the generic delete message.
-            If TypeOf Ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(Ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf Ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(Ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 result = New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(Ex.Message), Ex)
             Else
                 result = New MethodResult("Error Deleting 'Fresh Insights Data Configuration Type' Record: " & Ex.Message, Ex)

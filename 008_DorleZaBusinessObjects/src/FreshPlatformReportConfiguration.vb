@@ -917,7 +917,7 @@ Public Class FreshPlatformReportConfiguration
             If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.rsDelete, value)
             Return New MethodResult(IMethodResult.MethodResultStatus.OK)
         Catch ex As Exception
-            If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 ' This exception is because the record is referenced by a foreign key 
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If

@@ -1088,10 +1088,10 @@ Public Class FreshPlatformReportFilter
                     Return New MethodResult(MethodResultStatus.Ok)
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode gets its message from
+                    ' A SqlException with this Number gets its message from
                     ' CreateForeignKeyConstraintErrorMessage. Every other failure gets the
                     ' generic text with the exception attached.
-                    If (TypeOf ex Is SqlException) AndAlso (DirectCast(ex, SqlException).ErrorCode = -2146232060) Then
+                    If (TypeOf ex Is SqlException) AndAlso (DirectCast(ex, SqlException).Number = 547) Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting '" & FreshPlatformReportFilter.ClassNameToText & "' Record: " & ex.Message, ex)

@@ -851,9 +851,9 @@ Imports Torvovia.Interfaces
                 Catch ex As Exception
                     If TypeOf ex Is SqlException Then
                         Dim sqlEx As SqlException = CType(ex, SqlException)
-                        ' Only SQL errors with this ErrorCode get the foreign-key wording.
+                        ' Only SQL errors with this Number get the foreign-key wording.
                         ' Every other failure gets the generic message below.
-                        If sqlEx.ErrorCode = -2146232060 Then
+                        If sqlEx.Number = 547 Then
                             Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -828,9 +828,9 @@ Public Class FreshPlatformReportFilterType
 
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode gets the foreign-key message. Any other
+                    ' A SqlException with this Number gets the foreign-key message. Any other
                     ' failure gets generic text that includes ex.Message.
-                    If TypeOf ex Is Data.SqlClient.SqlException AndAlso CType(ex, Data.SqlClient.SqlException).ErrorCode = &H80131904 Then
+                    If TypeOf ex Is Data.SqlClient.SqlException AndAlso CType(ex, Data.SqlClient.SqlException).Number = 547 Then
                         Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New Torvovia.Core.MethodResult("Error Deleting 'Fresh Platform Report Filter Type' Record: " & ex.Message, ex)

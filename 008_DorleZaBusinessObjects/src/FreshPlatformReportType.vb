@@ -588,10 +588,10 @@ Public Class FreshPlatformReportType
             If broadCastEvents Then BroadCast(IObjectEvents.zalbeRexAction.ObjectDeleted, value)
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
         Catch ex As Exception
-            ' A SqlException with this ErrorCode gets its message from
+            ' A SqlException with this Number gets its message from
             ' CreateForeignKeyConstraintErrorMessage. Every other failure gets the generic
             ' delete message.
-            If (TypeOf ex Is SqlClient.SqlException) AndAlso (CType(ex, SqlClient.SqlException).ErrorCode = -2146232060) Then
+            If (TypeOf ex Is SqlClient.SqlException) AndAlso (CType(ex, SqlClient.SqlException).Number = 547) Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Fresh Platform Report Type' Record: " & ex.Message, ex)

@@ -919,9 +919,9 @@ Public Class FruitLabel
 
         Catch ex As Exception
             If TypeOf ex Is SqlClient.SqlException Then
-                ' Only a SqlException with this ErrorCode gets the foreign-key message. Every
+                ' Only a SqlException with this Number gets the foreign-key message. Every
                 ' other failure gets the generic text with the exception message appended.
-                If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, SqlClient.SqlException).Number = 547 Then
                     Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -675,9 +675,9 @@ Imports System.Runtime.Serialization
 			Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
 		Catch ex As Exception
-			' SqlExceptions with this ErrorCode get a foreign-key constraint message built from
+			' SqlExceptions with this Number get a foreign-key constraint message built from
 			' the server text; any other failure keeps the raw message.
-			If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+			If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
 				Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 			Else
 				Return New MethodResult("Error Deleting 'Functionality' Record: " & ex.Message, ex)

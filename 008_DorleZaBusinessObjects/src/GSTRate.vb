@@ -1099,7 +1099,7 @@ Public Class GSTRate
                     ' Use a variable (Exception type) to determine if we have a Foreign Key (FK)
                     ' Constraint error
 
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
 

@@ -851,7 +851,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
                        ' Only this error code gets the foreign-key message from
                        ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the
                        ' generic deleting message.
-                       If sqlEx.ErrorCode = -2146232060 Then
+                       If sqlEx.Number = 547 Then
                            Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                        End If
                    End If

@@ -702,7 +702,7 @@ Public Class GardeLinApiConnectionFacility : Inherits Torvovia.Core.BaseBusiness
         Catch objException As Exception
 
           If TypeOf objException Is SqlClient.SqlException Then
-            If DirectCast(objException, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If DirectCast(objException, SqlClient.SqlException).Number = 547 Then
               Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(objException.Message), objException)
             End If
           End If

@@ -938,10 +938,10 @@ Public Class GardeLinApiConnectionInwardReceiptCharacteristic
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
-                    ' Only a SqlException with this ErrorCode is reported through the
+                    ' Only a SqlException with this Number is reported through the
                     ' foreign-key message helper. Every other failure gets the generic
                     ' deletion message.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'GardeLin Api Connection Inward Receipt Characteristic' Record: " & ex.Message, ex)

@@ -726,10 +726,10 @@ Imports System.Data.Common
 
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     Catch ex As Exception
-                        ' Only a SqlException with this ErrorCode gets the foreign key message
+                        ' Only a SqlException with this Number gets the foreign key message
                         ' built by CoreApplication. Every other exception is returned with the
                         ' generic text plus the original message.
-                        If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         Else
                             Return New MethodResult("Error Deleting 'GardeLin Api Connection Marketer' Record: " & ex.Message, ex)

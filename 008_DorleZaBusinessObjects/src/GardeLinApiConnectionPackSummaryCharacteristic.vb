@@ -710,7 +710,7 @@ Public Class GardeLinApiConnectionPackSummaryCharacteristic
                     ' text and the exception attached.
                     If TypeOf (ex) Is SqlClient.SqlException Then
                         'Did it fail because of a foreign key constraint
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

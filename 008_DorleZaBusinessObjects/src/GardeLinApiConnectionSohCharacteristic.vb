@@ -828,7 +828,7 @@ Public Class GardeLinApiConnectionSohCharacteristic
                     'SQL2005 error code to display is "The DELETE statement conflicted with the SAME TABLE REFERENCE constraint 'constraintname'"
                     If TypeOf ex Is SqlClient.SqlException Then
                         Dim sqlEx As SqlClient.SqlException = CType(ex, SqlClient.SqlException)
-                        If sqlEx.ErrorCode = -2146232060 Then
+                        If sqlEx.Number = 547 Then
                             res = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         Else
                             res = New MethodResult("Error Deleting 'GardeLin Api Connection Soh Characteristic' Record: " & ex.Message, ex)

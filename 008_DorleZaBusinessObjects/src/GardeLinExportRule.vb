@@ -646,12 +646,12 @@ Public Class GardeLinExportRule
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
         Catch ex As Exception
-            ' A SqlException with this ErrorCode gets its message rewritten by
+            ' A SqlException with this Number gets its message rewritten by
             ' CoreApplication.CreateForeignKeyConstraintErrorMessage. Every other exception is
             ' reported with the raw message and the class name.
             If TypeOf ex Is SqlException Then
                 Dim myEx As SqlException = CType(ex, SqlException)
-                If myEx.ErrorCode = -2146232060 Then
+                If myEx.Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

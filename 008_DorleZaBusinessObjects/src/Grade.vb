@@ -1213,7 +1213,7 @@ Public Class Grade
                     ' A SqlException with this error code gets its message from the
                     ' foreign-key message builder. Every other exception gets a generic
                     ' message carrying the exception text.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Dim oMRR = New Torvovia.Core.MethodResult("Error Deleting 'Grade' Record: " + ex.Message, ex)

@@ -1262,10 +1262,10 @@ Public Class Grader : Inherits BaseBusinessClass
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
         Catch ex As Exception
-            ' A SqlException with this ErrorCode gets a message from
+            ' A SqlException with this Number gets a message from
             ' CoreApplication.CreateForeignKeyConstraintErrorMessage. Any other exception is
             ' reported with its raw message.
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Grader' Record: " & ex.Message, ex)

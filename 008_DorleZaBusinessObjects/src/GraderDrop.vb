@@ -651,7 +651,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, broadCastEvents As
 				' constraint message. All other failures get the generic text below.
 				If TypeOf (ex) Is Data.SqlClient.SqlException Then
 					Dim sqlex As Data.SqlClient.SqlException = ex
-					If sqlex.ErrorCode = -2146232060 Then
+					If sqlex.Number = 547 Then
 						Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					End If
 				End If

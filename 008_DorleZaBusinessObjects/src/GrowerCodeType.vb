@@ -982,9 +982,9 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
      Return New MethodResult(eStatus:=IMethodResult.MethodResultStatus.Successful)
 
    Catch ex As Exception
-     ' A SqlException with this ErrorCode is reported through the foreign-key message helper. Any
+     ' A SqlException with this Number is reported through the foreign-key message helper. Any
      ' other failure keeps the raw exception message.
-     If (TypeOf ex Is System.Data.SqlClient.SqlException) AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+     If (TypeOf ex Is System.Data.SqlClient.SqlException) AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
        Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
      Else
        Return New MethodResult("Error Deleting 'Grower Code Type' Record: " & ex.Message, ex)

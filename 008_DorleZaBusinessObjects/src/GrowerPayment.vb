@@ -1066,7 +1066,7 @@ Public Class GrowerPayment
                     ' A SqlException with this error code is reported using the message built
                     ' by CreateForeignKeyConstraintErrorMessage. Any other exception returns
                     ' its raw message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Grower Payment' Record: " & ex.Message, ex)

@@ -837,7 +837,7 @@ Public Class GrowerPaymentIncomeLine
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     Catch ex As Exception
                         If TypeOf ex Is SqlClient.SqlException Then
-                            If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then ' foreign key conflict 
+                            If CType(ex, SqlClient.SqlException).Number = 547 Then ' foreign key conflict 
                                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                             End If
                         End If

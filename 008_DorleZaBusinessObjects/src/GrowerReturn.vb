@@ -738,9 +738,9 @@ Imports Torvovia.Core
                         Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is turned into the framework's
+                    ' A SqlException with this Number is turned into the framework's
                     ' foreign-key message. Every other error gets the generic delete message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New Torvovia.Core.MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New Torvovia.Core.MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

@@ -711,9 +711,9 @@ Public Class GrowingMethod
                     Return New MethodResult(IMethodResult.MethodResultStatus.Ok)
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is turned into the shared foreign key
+                    ' A SqlException with this Number is turned into the shared foreign key
                     ' message. Any other exception keeps its own message.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Growing Method' Record: " & ex.Message, ex)

@@ -692,7 +692,7 @@ Imports System.Data.SqlClient
                         If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     Catch ex As Exception
-                        If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                         Return New MethodResult("Error Deleting '" & GrowingRegion.ClassNameToText & "' Record: " & ex.Message, ex)

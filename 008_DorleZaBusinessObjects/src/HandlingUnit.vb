@@ -984,7 +984,7 @@ Public Class HandlingUnit
                 Catch sqlExcp As Exception
                     ' A SqlException with this error code gets the shared foreign-key message.
                     ' Every other exception gets the generic delete message.
-                    If TypeOf (sqlExcp) Is SqlClient.SqlException AndAlso DirectCast(sqlExcp, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (sqlExcp) Is SqlClient.SqlException AndAlso DirectCast(sqlExcp, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(sqlExcp.Message), sqlExcp)
                     End If
 

@@ -774,9 +774,9 @@ Public Class HandlingUnitType : Inherits BaseBusinessClass : Implements ICharact
 
         Catch ex As Exception
             If TypeOf ex Is SqlClient.SqlException Then
-                ' Only SqlExceptions with this exact ErrorCode are reported as foreign-key
+                ' Only SqlExceptions with this exact Number are reported as foreign-key
                 ' conflicts. Every other exception falls through to the generic message below.
-                If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

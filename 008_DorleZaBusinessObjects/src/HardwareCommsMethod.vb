@@ -845,10 +845,10 @@ Public Class HardwareCommsMethod
                     result = New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' Only a SqlException with this ErrorCode gets the foreign-key message. Any
+                    ' Only a SqlException with this Number gets the foreign-key message. Any
                     ' other exception falls through to the generic message.
                     If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -704,7 +704,7 @@ Public Class HardwareDataFormat
 
             ' A SqlException with this error code is turned into the foreign-key message. Any
             ' other exception gets the generic delete message.
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

@@ -940,7 +940,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
             Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
         Catch ex As Exception
-            If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Hardware Peripheral' Record: " & ex.Message, ex)

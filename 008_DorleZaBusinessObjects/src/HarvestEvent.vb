@@ -863,7 +863,7 @@ UIHint("HiddenInput")>
       Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
     Catch dbEx As System.Data.SqlClient.SqlException
-      If dbEx.ErrorCode = -2146232060 Then
+      If dbEx.Number = 547 Then
         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(dbEx.Message), dbEx)
       Else
         Return New MethodResult("Error Deleting 'Harvest Event' Record: " & dbEx.Message, dbEx)

@@ -695,10 +695,10 @@ Public Class HarvestEventPickDate
                             Return (New MethodResult(IMethodResult.MethodResultStatus.Success))
                         End With
                     Catch ex As Exception
-                        ' SqlExceptions with this ErrorCode are turned into the foreign-key
+                        ' SqlExceptions with this Number are turned into the foreign-key
                         ' message from CoreApplication. Every other exception is reported with
                         ' its own message.
-                        If (Not TypeOf (ex) Is SqlClient.SqlException) OrElse Not CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If (Not TypeOf (ex) Is SqlClient.SqlException) OrElse Not CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return (New MethodResult("Error Deleting 'Harvest Event Pick Date' Record: " & ex.Message, ex))
                         Else
                             Return (New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex))

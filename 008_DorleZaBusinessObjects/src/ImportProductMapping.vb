@@ -803,9 +803,9 @@ Public Class ImportProductMapping
                         result = New MethodResult(IMethodResult.MethodResultStatus.Complete)
                     Catch ex As Exception
                         Dim e As SqlClient.SqlException = TryCast(ex, SqlClient.SqlException)
-                        ' SqlExceptions with this ErrorCode get the foreign key constraint
+                        ' SqlExceptions with this Number get the foreign key constraint
                         ' message. All other exceptions get the general delete message.
-                        If e IsNot Nothing AndAlso e.ErrorCode = -2146232060 Then
+                        If e IsNot Nothing AndAlso e.Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                         result = New MethodResult("Error Deleting 'Import Product Mapping' Record: " & ex.Message, ex)

@@ -718,7 +718,7 @@ Public Class InspectionLocation
                     Return New MethodResult(IMethodResult.MethodResultStatus.OK)
 
                 Catch ex As Exception
-                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = &H80131904 Then
+                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult(String.Concat("Error Deleting 'Inspection Location' Record: ", ex.Message), ex)

@@ -716,7 +716,7 @@ Public Class InspectionOperator
                 Catch ex As Exception
                     'Trap Foreign Key Constraint Errors and display a standard Delete Constraint Error message
                     'Else display the actual SqlException
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Inspection Operator' Record: " & ex.Message, ex)

@@ -937,11 +937,11 @@ Public Class InstoreProductInwardSummary
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode gets the foreign-key constraint message
+                    ' A SqlException with this Number gets the foreign-key constraint message
                     ' built by CoreApplication. Every other exception gets the generic message
                     ' with ex.Message appended.
                     If TypeOf (ex) Is System.Data.SqlClient.SqlException Then
-                        If DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

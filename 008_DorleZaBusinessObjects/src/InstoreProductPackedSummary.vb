@@ -655,7 +655,7 @@ Public Class InstoreProductPackedSummary
                 Catch ex As Exception
                     ' SqlExceptions with this error code get the foreign-key constraint message.
                     ' Any other exception falls through to the generic text.
-                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Instore Product Packed Summary' Record: " & ex.Message, ex)

@@ -638,10 +638,10 @@ Public Class IntendedRunType
                     Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful)
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is reported through
+                    ' A SqlException with this Number is reported through
                     ' CreateForeignKeyConstraintErrorMessage. Every other exception gets a generic
                     ' delete message.
-                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         methodResult = New Torvovia.Core.MethodResult("Error Deleting 'Intended Run Type' Record: " & ex.Message, ex)

@@ -998,10 +998,10 @@ Public Class InventoryImportFormat
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' SqlExceptions with this error code are reported through CoreApplication's
+                    ' SqlExceptions with this error number are reported through CoreApplication's
                     ' foreign-key message. Every other exception gets the generic text with
                     ' ex.Message appended.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = &H80131904 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Inventory Import Format' Record: " & ex.Message, ex)

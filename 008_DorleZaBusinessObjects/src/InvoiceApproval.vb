@@ -694,10 +694,10 @@ Public Class InvoiceApproval
 					Return New MethodResult(MethodResultStatus.Success)
 
 				Catch ex As Exception
-					' Only SqlExceptions with this ErrorCode get the foreign-key wording.
+					' Only SqlExceptions with this Number get the foreign-key wording.
 					' Every other failure uses the generic message.
 					If TypeOf (ex) Is SqlClient.SqlException Then
-						If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+						If CType(ex, SqlClient.SqlException).Number = 547 Then
 							Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 						End If
 					End If

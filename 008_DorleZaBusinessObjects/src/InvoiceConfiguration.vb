@@ -988,12 +988,12 @@ Public Class InvoiceConfiguration
                         End With
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     Catch ex As Exception
-                        ' SqlExceptions carrying this ErrorCode get their message reworded by
+                        ' SqlExceptions carrying this Number get their message reworded by
                         ' CreateForeignKeyConstraintErrorMessage, and any other failure gets
                         ' the generic message below. Either way the exception is returned
                         ' inside the result, not thrown.
                         If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso _
-                        CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                         Return New MethodResult("Error Deleting 'Invoice Configuration' Record: " & ex.Message, ex)

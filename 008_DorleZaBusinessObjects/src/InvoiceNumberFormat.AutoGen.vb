@@ -802,7 +802,7 @@ Partial Public Class InvoiceNumberFormat
                 Catch exSql As Exception
 
                     If TypeOf exSql Is SqlException Then
-                        If CType(exSql, SqlException).ErrorCode() = &H80131904 Then
+                        If CType(exSql, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(exSql.Message), exSql)
                         End If
                     End If

@@ -1009,7 +1009,7 @@ Public Class InvoiceType
 
                     If TypeOf (ex) Is System.Data.SqlClient.SqlException Then
 
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = &H80131904 Then
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
 

@@ -729,10 +729,10 @@ Public Class InwardReceiptCharacteristic
                             End If
                         End If
                     Catch ex As Exception
-                        ' SqlExceptions with this ErrorCode get their message rebuilt by
+                        ' SqlExceptions with this Number get their message rebuilt by
                         ' CreateForeignKeyConstraintErrorMessage. Any other failure is wrapped
                         ' with its raw message.
-                        If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         Else
                             Return New MethodResult("Error Deleting 'Inward Receipt Characteristic' Record: " & ex.Message, ex)

@@ -775,7 +775,7 @@ Imports System.ComponentModel.DataAnnotations
 
         Catch ex As Exception
           If TypeOf ex Is SqlException Then
-            If CType(ex, SqlException).ErrorCode = &H80131904 Then
+            If CType(ex, SqlException).Number = 547 Then
               Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
           End If

@@ -902,10 +902,10 @@ Public Class InwardsBinLine
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' An SqlException with this ErrorCode is reported through
+                    ' An SqlException with this Number is reported through
                     ' CreateForeignKeyConstraintErrorMessage. Every other exception gives the
                     ' generic delete message.
-                    If TypeOf ex Is Global.System.Data.SqlClient.SqlException AndAlso CType(ex, Global.System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is Global.System.Data.SqlClient.SqlException AndAlso CType(ex, Global.System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting '" & "Inwards Bin Line" & "' Record: " & ex.Message, ex)

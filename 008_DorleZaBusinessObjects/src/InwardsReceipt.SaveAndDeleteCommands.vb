@@ -259,9 +259,9 @@ Partial Public Class InwardsReceipt
           Return methodResult
 
         Catch ex As Exception
-          ' SqlExceptions with this ErrorCode get the foreign-key message builder. Any other
+          ' SqlExceptions with this Number get the foreign-key message builder. Any other
           ' exception is wrapped with a generic prefix and returned, not rethrown.
-          If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           Else
             Return New MethodResult(String.Format("{0}{1}", "Error Deleting 'Inwards Receipt' Record: ", ex.Message), ex)

@@ -657,7 +657,7 @@ Public Class InwardsReceiptFileFormat
             Return New MethodResult(IMethodResult.MethodResultStatus.OK)
         Catch ex As Exception
             If TypeOf (ex) Is System.Data.SqlClient.SqlException Then
-                If DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -734,7 +734,7 @@ Public Class InwardsReceiptPackagaingMaterialSummary
 
         Catch ex As Exception
             If TypeOf (ex) Is SqlException Then
-                If CType(ex, SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -971,7 +971,7 @@ Imports System.ComponentModel.DataAnnotations
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
         Catch ex As Exception
-            If TypeOf ex Is SqlException AndAlso (CType(ex, SqlException).ErrorCode = -2146232060) Then
+            If TypeOf ex Is SqlException AndAlso (CType(ex, SqlException).Number = 547) Then
                 'Trying to delete a parent record a record that has record in a child table which forbids a delete
                 'The delete is attempted to trap this exception
 

@@ -694,11 +694,11 @@ RadPropertyKey(InwardsReceiptPalletSummary.TABLE_NAME, "PalletTypeId"),
 
 
                 Catch ex As Exception
-                    ' Only this ErrorCode is turned into the foreign-key constraint message. Every
+                    ' Only this Number is turned into the foreign-key constraint message. Every
                     ' other failure gets the generic message with the exception text.
                     If TypeOf (ex) Is SqlClient.SqlException Then
 
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

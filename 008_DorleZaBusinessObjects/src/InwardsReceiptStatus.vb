@@ -740,10 +740,10 @@ Public Class InwardsReceiptStatus
           Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
-          ' Only a SqlException with this ErrorCode gets the foreign-key message. Every other
+          ' Only a SqlException with this Number gets the foreign-key message. Every other
           ' exception falls through to the generic message.
           If TypeOf (ex) Is SqlException Then
-            If DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+            If DirectCast(ex, SqlException).Number = 547 Then
               Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
           End If

@@ -1240,7 +1240,7 @@ Public Class InwardsTrans
 		Catch ex As Exception
 			If TypeOf ex Is SqlClient.SqlException Then
 				Dim sqlEx As SqlClient.SqlException = ex
-				If sqlEx.ErrorCode = -2146232060 Then
+				If sqlEx.Number = 547 Then
 					Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 				End If
 			End If

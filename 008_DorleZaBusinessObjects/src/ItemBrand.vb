@@ -840,10 +840,10 @@ Public Class ItemBrand
 
 
 				Catch ex As Exception
-					' A SqlException with this ErrorCode is routed through
+					' A SqlException with this Number is routed through
 					' CreateForeignKeyConstraintErrorMessage. Any other exception gets the
 					' generic delete message.
-					If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+					If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
 						myMethodResult = New MethodResult(CType(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), String), ex)
 
 					Else

@@ -796,9 +796,9 @@ Public Class LabelPrinterDefaults
           End If
         Catch ex As Exception
           Dim SqlEx As SqlClient.SqlException = TryCast(ex, SqlClient.SqlException)
-          ' SqlExceptions with this ErrorCode are reported with the foreign-key constraint
+          ' SqlExceptions with this Number are reported with the foreign-key constraint
           ' message. Every other exception gets the generic delete message.
-          If SqlEx IsNot Nothing AndAlso SqlEx.ErrorCode = -2146232060 Then
+          If SqlEx IsNot Nothing AndAlso SqlEx.Number = 547 Then
             Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           End If
           Return New MethodResult("Error Deleting 'Label Printer Defaults' Record: " & ex.Message, ex)

@@ -926,7 +926,7 @@ Public Class LabelType
            If TypeOf ex Is Global.System.Data.SqlClient.SqlException Then
              ' Only this SqlException error code is reported through the foreign-key message.
              ' Every other exception gets the generic delete message.
-             If CType(ex, Global.System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+             If CType(ex, Global.System.Data.SqlClient.SqlException).Number = 547 Then
                Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
              End If
            End If

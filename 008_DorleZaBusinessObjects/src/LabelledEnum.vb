@@ -572,9 +572,9 @@ Public Overrides Function DeleteRecord(ByVal value As Object, broadCastEvents As
         End If
         Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
     Catch ex As Exception
-        ' A SqlException with this ErrorCode is turned into the application's foreign-key
+        ' A SqlException with this Number is turned into the application's foreign-key
         ' constraint message. Any other failure is wrapped with a generic delete message.
-        If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+        If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
         End If
         Return New MethodResult("Error Deleting 'Labelled Enum' Record: " & ex.Message, ex)

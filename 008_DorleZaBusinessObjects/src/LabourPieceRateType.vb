@@ -1026,7 +1026,7 @@ Imports Torvovia.Interfaces
                 Catch ex As Exception
                     If TypeOf ex Is SqlClient.SqlException Then
 
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             ' A foreign key constraint error.
                             retStatus = New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                             ' Exit Try skips the generic message below, so the foreign-key message

@@ -873,7 +873,7 @@ Public Class LabourRole
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
                 Catch myException As Exception
-                    If TypeOf myException Is SqlClient.SqlException AndAlso CType(myException, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf myException Is SqlClient.SqlException AndAlso CType(myException, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(myException.Message), myException)
                     End If
                     Return New MethodResult("Error Deleting 'Labour Role' Record: " & myException.Message, myException)

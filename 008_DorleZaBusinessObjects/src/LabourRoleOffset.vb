@@ -806,7 +806,7 @@ Public Class LabourRoleOffset
         Catch ex As Exception
             ' Only SqlExceptions with this error code are worded as a foreign-key conflict. Every
             ' other failure gets the generic prefix plus the exception's message.
-            If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                 Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New Torvovia.Core.MethodResult("Error Deleting 'Labour Role Offset' Record: " & ex.Message, ex)

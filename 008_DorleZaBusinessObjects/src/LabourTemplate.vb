@@ -756,7 +756,7 @@ Public Class LabourTemplate
           Return New MethodResult(IMethodResult.MethodResultStatus.Passed)
 
         Catch ex As Exception
-          If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+          If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           Else
             Return New MethodResult("Error Deleting 'Labour Template' Record: " & ex.Message, ex)

@@ -595,10 +595,10 @@ Public Class LabourTemplateType
                     End If
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch exp As Exception
-                    ' Only a SqlException with this ErrorCode gets the foreign key message. Every
+                    ' Only a SqlException with this Number gets the foreign key message. Every
                     ' other failure gets the generic delete message.
                     If TypeOf exp Is SqlClient.SqlException AndAlso
-                    CType(exp, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    CType(exp, SqlClient.SqlException).Number = 547 Then
                         Return New Torvovia.Core.MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(exp.Message), exp)
                     Else
                         Return New MethodResult("Error Deleting 'Labour Template Type' Record: " & exp.Message, exp)

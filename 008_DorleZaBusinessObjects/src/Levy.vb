@@ -732,7 +732,7 @@ Public Class Levy
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
                 Catch x As Exception
-                    If TypeOf x Is SqlClient.SqlException AndAlso CType(x, SqlClient.SqlException).ErrorCode = -2146232060 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(x.Message), x)
+                    If TypeOf x Is SqlClient.SqlException AndAlso CType(x, SqlClient.SqlException).Number = 547 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(x.Message), x)
                     Return New MethodResult("Error Deleting 'Levy' Record: " & x.Message, x)
                 End Try
         End Select

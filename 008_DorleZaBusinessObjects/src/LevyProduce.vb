@@ -733,7 +733,7 @@ System.ComponentModel.DataAnnotations.UIHint("HiddenInput")>
 					Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 				Catch ex As Exception
 					' If this is a check constraint violation, then give the user a generic message
-					If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+					If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					End If
 					Return New MethodResult("Error Deleting 'Levy Produce' Record: " & ex.Message, ex)

@@ -722,9 +722,9 @@ Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatu
                If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.AfterDelete, value)
                Return New MethodResult(MethodResultStatus.Success)
             Catch ex As Exception
-               ' An SqlException whose ErrorCode equals this value is reported with the
+               ' An SqlException whose Number equals this value is reported with the
                ' foreign-key message. Any other exception gets the generic delete message.
-               If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+               If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                   Return New MethodResult(CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                Else
                   Return New MethodResult("Error Deleting 'Link Variety' Record: " & ex.Message, ex)

@@ -719,10 +719,10 @@ Public Class LocationColumn
                 Catch ex As Exception
                     'Check for a foreign key error and return a predefined message
                     If TypeOf (ex) Is System.Data.SqlClient.SqlException Then
-                        ' A SqlException with this ErrorCode gets the message built by
+                        ' A SqlException with this Number gets the message built by
                         ' CreateForeignKeyConstraintErrorMessage. Every other exception is
                         ' reported with the fixed prefix below.
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

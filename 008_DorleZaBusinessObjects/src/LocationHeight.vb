@@ -818,7 +818,7 @@ Partial Public Class LocationHeight
         Catch ex As Exception
             ' This SqlException error code is reported through the foreign-key message
             ' builder. All other exceptions get the general delete message.
-            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Location Height' Record: " & ex.Message, ex)

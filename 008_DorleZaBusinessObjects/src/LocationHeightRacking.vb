@@ -858,10 +858,10 @@ Partial Public Class LocationHeightRacking
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' A SqlException carrying this ErrorCode gets its message rewritten by the
+                    ' A SqlException carrying this Number gets its message rewritten by the
                     ' foreign-key message builder. Every other exception gets the generic delete
                     ' message.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Location Height Racking' Record: " & ex.Message, ex)

@@ -488,10 +488,10 @@ Public Class LocationRoom
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
                 Catch ex As System.Exception
-                    ' SqlExceptions with this ErrorCode get a foreign-key style message from
+                    ' SqlExceptions with this Number get a foreign-key style message from
                     ' CoreApplication. Any other exception gets the generic message.
                     If TypeOf ex Is SqlClient.SqlException Then
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)
                 End Try

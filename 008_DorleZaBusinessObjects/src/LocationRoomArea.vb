@@ -846,10 +846,10 @@ Public Class LocationRoomArea
                     ' If the record cannot be deleted due to foreign key constraints
                     ' then return a suitable error message.
                     If TypeOf ex Is SqlClient.SqlException Then
-                        ' A SqlException with this ErrorCode is turned into the foreign-key
+                        ' A SqlException with this Number is turned into the foreign-key
                         ' constraint message. Every other exception gets the generic delete
                         ' message.
-                        If (CType(ex, SqlClient.SqlException).ErrorCode = -2146232060) Then
+                        If (CType(ex, SqlClient.SqlException).Number = 547) Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -538,7 +538,7 @@ Public Class LocationRoomDoorLocation
 					' A SqlException with this error code gets the message built by
 					' CreateForeignKeyConstraintErrorMessage; anything else gets the generic
 					' delete message.
-					If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+					If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
 						Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					Else
 						Return New MethodResult("Error Deleting 'Location Room Door Location' Record: " & ex.Message, ex)

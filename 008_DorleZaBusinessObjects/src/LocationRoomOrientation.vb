@@ -718,7 +718,7 @@ Partial Public Class LocationRoomOrientation
                     Return New MethodResult(MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting '" & Me.ClassNameAsWords & "' Record: " & ex.Message, ex)

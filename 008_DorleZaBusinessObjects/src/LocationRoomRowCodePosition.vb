@@ -874,7 +874,7 @@ Public Class LocationRoomRowCodePosition
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
                     ' Trap Foreign Key Constraint and return special error message
-                    If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Location Room Row Code Position' Record: " & ex.Message, ex)

@@ -866,9 +866,9 @@ Public Class LocationRow
           Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
-          ' A SqlException with this ErrorCode gets the framework's foreign-key wording. Every
+          ' A SqlException with this Number gets the framework's foreign-key wording. Every
           ' other exception gets the generic delete message with the raw text.
-          If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           Else
             Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

@@ -811,7 +811,7 @@ Public Class LocationRowToLocationColumn
                     ' A SqlException with this error code is turned into the foreign-key
                     ' message built by CoreApplication. Any other exception gets a generic
                     ' message that includes ex.Message.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Location Row To Location Column' Record: " & ex.Message, ex)

@@ -667,7 +667,7 @@ Imports Torvovia.Interfaces
         Catch ex As Exception
             ' A SqlException with this error code is reported through the foreign-key message
             ' builder. Every other failure gets the generic message with the exception text.
-            If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                 ' https://support.microsoft.com/en-us/kb/306269
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If

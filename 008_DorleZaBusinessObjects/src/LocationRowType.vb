@@ -614,10 +614,10 @@ Public Class LocationRowType
 
                 Catch ex As Exception
                     If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                        ' Only a SqlException with this exact ErrorCode gets the foreign-key
+                        ' Only a SqlException with this exact Number gets the foreign-key
                         ' wording. Every other failure, SQL or not, uses the generic message
                         ' below.
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

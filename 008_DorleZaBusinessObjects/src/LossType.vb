@@ -648,10 +648,10 @@ Public Class LossType
         Catch ex As Exception
             Dim sqlExpection As System.Data.SqlClient.SqlException = TryCast(ex, System.Data.SqlClient.SqlException)
             If (sqlExpection IsNot Nothing) Then
-                ' A SqlException with this ErrorCode is reported through the foreign-key
+                ' A SqlException with this Number is reported through the foreign-key
                 ' constraint message. Any other failure gets the generic delete message with the
                 ' exception attached.
-                If (sqlExpection.ErrorCode = -2146232060) Then
+                If (sqlExpection.Number = 547) Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

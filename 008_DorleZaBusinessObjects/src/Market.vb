@@ -687,7 +687,7 @@ Public Class Market
 			Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
 		Catch ex As Exception
-			If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+			If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
 				Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 			End If
 			Return New MethodResult("Error Deleting 'Market' Record: " & ex.Message, ex)

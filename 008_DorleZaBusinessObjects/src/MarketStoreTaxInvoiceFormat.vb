@@ -880,10 +880,10 @@ Public Class MarketStoreTaxInvoiceFormat
 					Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
 				Catch ex As Exception
-					' A SqlException with this ErrorCode gets its message built by
+					' A SqlException with this Number gets its message built by
 					' CreateForeignKeyConstraintErrorMessage. Every other exception is
 					' reported with its own message.
-					If TypeOf (ex) Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+					If TypeOf (ex) Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
 						'Refer to Microsoft KnowledgeBase Article - 7004900294. 
 						'    See http://www.microsoft.com/technet/support/ee/transform.aspx?ProdName=SQL+Server&ProdVer=2000.00-sql2000&EvtSrc=MSSQLServer&EvtID=546&LCID=1033
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)

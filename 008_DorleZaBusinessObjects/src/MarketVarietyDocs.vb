@@ -1355,10 +1355,10 @@ Public Class MarketVarietyDocs
 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is reported through
+                    ' A SqlException with this Number is reported through
                     ' CreateForeignKeyConstraintErrorMessage. Any other exception gets the generic
                     ' delete message.
-                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Market Variety Docs' Record: " & ex.Message, ex)

@@ -1238,10 +1238,10 @@ Public Class MarketerToCustomerGroup
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
                 Catch ex As Exception
-                    ' Only SqlExceptions with this ErrorCode are turned into the foreign-key
+                    ' Only SqlExceptions with this Number are turned into the foreign-key
                     ' constraint message; every other exception gets the generic text below.
                     If TypeOf (ex) Is SqlException AndAlso
-                            (CType(ex, SqlException).ErrorCode = -2146232060) Then
+                            (CType(ex, SqlException).Number = 547) Then
                         Return New MethodResult(
                             Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If

@@ -771,9 +771,9 @@ Public Class MasterPurchaseOrderHandlingUnitSummary
 
         Catch ex As Exception
 
-            ' A SqlException with this ErrorCode gets the foreign-key message built by
+            ' A SqlException with this Number gets the foreign-key message built by
             ' CoreApplication. Any other exception gets the generic delete message.
-            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

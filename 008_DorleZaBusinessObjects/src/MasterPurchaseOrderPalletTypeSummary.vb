@@ -711,8 +711,8 @@ Public Class MasterPurchaseOrderPalletTypeSummary
                     Return New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    Const SQL_SERVER_ERR_CONSTRAINT As Integer = -2146232060 'A foreign key constraint error has occured
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = SQL_SERVER_ERR_CONSTRAINT Then
+                    Const SQL_SERVER_ERR_CONSTRAINT As Integer = 547 'A foreign key constraint error has occured
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = SQL_SERVER_ERR_CONSTRAINT Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Master Purchase Order Pallet Type Summary' Record: " & ex.Message, ex)

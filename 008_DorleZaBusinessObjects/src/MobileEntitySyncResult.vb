@@ -756,7 +756,7 @@ Public Class MobileEntitySyncResult
                     ' exception gets the generic text below.
                     If TypeOf ex Is SqlClient.SqlException Then
                         Dim sqlex = DirectCast(ex, SqlClient.SqlException)
-                        If sqlex.ErrorCode = -2146232060 Then
+                        If sqlex.Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -744,7 +744,7 @@ Public Class MyobArJobNumber
 
                     Catch Ex As System.Data.SqlClient.SqlException
 
-                        If Ex.ErrorCode = -2146232060 Then
+                        If Ex.Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(Ex.Message), Ex)
                         Else
                             Return New MethodResult("Error Deleting 'Myob Ar Job Number' Record: " + Ex.Message, Ex)

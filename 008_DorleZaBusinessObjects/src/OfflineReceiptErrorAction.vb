@@ -719,7 +719,7 @@ Public Class OfflineReceiptErrorAction : Inherits BaseBusinessClass
 					' CreateForeignKeyConstraintErrorMessage. Every other failure gets the
 					' generic message below.
 					If TypeOf ex Is SqlClient.SqlException Then
-						If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+						If CType(ex, SqlClient.SqlException).Number = 547 Then
 							Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 						End If
 					End If

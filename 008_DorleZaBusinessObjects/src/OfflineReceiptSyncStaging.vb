@@ -671,7 +671,7 @@ Partial Public Class OfflineReceiptSyncStaging
             Return New MethodResult(MethodResultStatus.Success)
         Catch ex As Exception
             'See if violation of foreign key constraint 
-            If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                 'Not much we can do - inform user that record re-linking is required.
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else

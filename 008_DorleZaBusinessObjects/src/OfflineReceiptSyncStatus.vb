@@ -631,7 +631,7 @@ Public Class OfflineReceiptSyncStatus
                     Return New MethodResult(IMethodResult.MethodResultStatus.Sucessful)
 
                 Catch ex As Exception
-                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Offline Receipt Sync Status' Record: " & ex.Message, ex)

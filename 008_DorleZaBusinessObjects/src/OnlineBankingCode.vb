@@ -1412,7 +1412,7 @@ Public Class OnlineBankingCode
                 ' SQL exceptions with this error code are reported with the foreign-key text built
                 ' by CoreApplication. Every other exception gets the general delete error text,
                 ' and in both cases the exception is returned, not thrown.
-                If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 Else
                     Return New MethodResult("Error Deleting 'Online Banking Code' Record: " & ex.Message, ex)

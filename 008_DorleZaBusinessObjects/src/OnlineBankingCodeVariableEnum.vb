@@ -557,11 +557,11 @@ Public Class OnlineBankingCodeVariableEnum
 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is reported through the shared
+                    ' A SqlException with this Number is reported through the shared
                     ' foreign-key constraint message. Every other failure gets the generic text
                     ' plus the exception message.
                     If TypeOf ex Is SqlClient.SqlException AndAlso
-                        CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Online Banking Code Variable Enum' Record: " & ex.Message, ex)

@@ -940,7 +940,7 @@ Public Class OperationalCostCharacteristic
             ' SqlExceptions with this error code get the foreign-key constraint message. All
             ' other errors are wrapped in the generic delete message.
             If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -638,7 +638,7 @@ Public Class OperationalCostGroup
 					Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
 				Catch ex As Exception
-					If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+					If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					End If
 					Return New MethodResult("Error Deleting 'Operational Cost Group' Record: " & ex.Message, ex)

@@ -677,10 +677,10 @@ Public Class OperationalCostObjectType
                         End If
                         Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
                     Catch ex As Exception
-                        ' A SqlException with this ErrorCode gets its message rebuilt by the
+                        ' A SqlException with this Number gets its message rebuilt by the
                         ' foreign-key message builder. Every other exception gets a generic
                         ' message with its raw text.
-                        If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
                             Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                         Return New Torvovia.Core.MethodResult("Error Deleting 'Operational Cost Object Type' Record: " & ex.Message, ex)

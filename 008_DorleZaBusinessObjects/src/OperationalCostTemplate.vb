@@ -829,9 +829,9 @@ Public Class OperationalCostTemplate
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
         Catch ex As Exception
-            ' SqlExceptions carrying this ErrorCode get the framework's foreign-key wording. Every
+            ' SqlExceptions carrying this Number get the framework's foreign-key wording. Every
             ' other exception reports its raw message.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Operational Cost Template' Record: " & ex.Message, ex)

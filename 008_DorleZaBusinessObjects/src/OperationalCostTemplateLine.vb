@@ -948,9 +948,9 @@ Public Class OperationalCostTemplateLine
 
         Catch ex As Exception
 
-            ' Only a SqlException carrying this ErrorCode is turned into a foreign-key message.
+            ' Only a SqlException carrying this Number is turned into a foreign-key message.
             ' All other exceptions fall through to the general message.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
 

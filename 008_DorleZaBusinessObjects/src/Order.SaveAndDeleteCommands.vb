@@ -389,7 +389,7 @@ Partial Public Class Order
 
                     ' Only a SqlException with this error code gets the foreign-key wording. Every
                     ' other exception gets the generic message below.
-                    If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
 

@@ -641,7 +641,7 @@ Partial Public Class OrderLine
                     ' A SqlException with this error code gets the foreign-key message from
                     ' CoreApplication. Any other failure gets the generic delete message.
                     If TypeOf ex Is SqlClient.SqlException _
-                        AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Order Line' Record: " & ex.Message, ex)

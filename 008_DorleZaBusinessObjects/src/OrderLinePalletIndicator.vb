@@ -709,12 +709,12 @@ Public Class OrderLinePalletIndicator
 
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
         Catch ex As Exception
-            ' A SqlException with this ErrorCode is reported through
+            ' A SqlException with this Number is reported through
             ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the generic
             ' message. Failures are returned, not thrown.
             If TypeOf ex Is System.Data.SqlClient.SqlException Then
                 Dim SQLEx As System.Data.SqlClient.SqlException = CType(ex, System.Data.SqlClient.SqlException)
-                If SQLEx.ErrorCode = -2146232060 Then
+                If SQLEx.Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -639,9 +639,9 @@ Public Class OrderMarketClearances
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
-                    ' Only a SqlException with this ErrorCode gets the foreign-key wording.
+                    ' Only a SqlException with this Number gets the foreign-key wording.
                     ' Every other failure is returned with its raw message.
-                    If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Order Market Clearances' Record: " & ex.Message, ex)

@@ -619,7 +619,7 @@ Public Class OrderSize
                         End If
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     Catch ex As Exception
-                        If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                         Return New MethodResult("Error Deleting 'Order Size' Record: " & ex.Message, ex)

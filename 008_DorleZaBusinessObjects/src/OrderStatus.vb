@@ -667,7 +667,7 @@ Public Class OrderStatus
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch excep As Exception
-                    If TypeOf excep Is SqlException AndAlso CType(excep, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf excep Is SqlException AndAlso CType(excep, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(excep.Message), excep)
                     Else
                         Return New MethodResult("Error Deleting 'Order Status' Record: " & excep.Message, excep)

@@ -1159,7 +1159,7 @@ WHERE OrderTemplateId = @OrderTemplateId and IsOrderedProduct = @IsOrderedProduc
           If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete,value)
              Return New MethodResult(IMethodResult.MethodResultStatus.Success)
          Catch ex As System.Exception
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Order Template' Record: " & ex.Message, ex)

@@ -1020,9 +1020,9 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
-            ' SqlExceptions carrying this ErrorCode are given the foreign-key constraint
+            ' SqlExceptions carrying this Number are given the foreign-key constraint
             ' wording from CoreApplication. Every other error gets the generic delete message.
-            If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Order Template Line' Record: " & ex.Message, ex)

@@ -682,7 +682,7 @@ Public Class OrderType
         Catch ex As Exception
             ' SqlExceptions with this error code are reported through the foreign key message.
             ' Any other failure gets the generic delete message.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             myMeth = New MethodResult("Error Deleting 'Order Type' Record: " & ex.Message, ex)

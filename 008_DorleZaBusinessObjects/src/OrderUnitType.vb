@@ -633,9 +633,9 @@ Public Class OrderUnitType
                     End If
                     Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Good)
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode gets the foreign-key message from
+                    ' A SqlException with this Number gets the foreign-key message from
                     ' CoreApplication. Any other exception returns its own message.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New Torvovia.Core.MethodResult("Error Deleting 'Order Unit Type' Record: " & ex.Message, ex)

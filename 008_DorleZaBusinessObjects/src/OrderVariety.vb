@@ -735,7 +735,7 @@ Public Class OrderVariety
                     If TypeOf ex Is System.Data.SqlClient.SqlException Then
                         ' A SqlException with this error code is reported through the foreign-key
                         ' message builder. Every other failure gets the generic delete message.
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -256,10 +256,10 @@ Partial Public Class OrderVersion
                     Return New MethodResult(MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' Only a SqlException with this ErrorCode is reported through the foreign-key
+                    ' Only a SqlException with this Number is reported through the foreign-key
                     ' message builder. Every other exception gets the generic Order Version
                     ' message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Order Version' Record: " & ex.Message, ex)

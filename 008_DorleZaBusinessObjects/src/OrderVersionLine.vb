@@ -1653,7 +1653,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
 				If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
 				Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 			Catch ex As Exception
-				If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+				If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
 					Return New Torvovia.Core.MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 				Else
 					Return New MethodResult("Error Deleting 'Order Version Line' Record: " & ex.Message, ex)

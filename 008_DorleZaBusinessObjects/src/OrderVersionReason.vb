@@ -724,7 +724,7 @@ End Function
 
     Catch ex As Exception
 
-			If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = CType(-2146232060, Integer) Then
+			If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
 				'SQL db-level Relational Integrity Error so let's make the message a bit more 
 				'preferable/readable for the consumer.
 				Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)

@@ -350,7 +350,7 @@ Partial Public Class Pack
 
 				Catch ex As Exception
 					' check the error code to see if this is a Foreign Key constraint violation
-					If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then ' it will return the CannotDeleteFKMsg
+					If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then ' it will return the CannotDeleteFKMsg
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					End If
 

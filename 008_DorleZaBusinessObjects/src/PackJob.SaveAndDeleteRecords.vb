@@ -562,7 +562,7 @@ Partial Public Class PackJob
                 Catch ex As Exception
                     ' A matching SqlException is reported with a foreign key constraint message.
                     ' Any other failure gets a generic message that includes the exception text.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Pack Job' Record: " & ex.Message, ex)

@@ -944,9 +944,9 @@ Public Class PackJobPalletIndicator
 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' Only a SqlException with this exact ErrorCode gets the foreign key message
+                    ' Only a SqlException with this exact Number gets the foreign key message
                     ' from CoreApplication; everything else is reported with its raw message.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Pack Job Pallet Indicator' Record: " & ex.Message, ex)

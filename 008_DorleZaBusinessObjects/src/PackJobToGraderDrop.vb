@@ -873,7 +873,7 @@ Inherits BaseBusinessClass
             Catch ex As Exception
                ' This error code is treated as a foreign key conflict and reworded through
                ' CreateForeignKeyConstraintErrorMessage. Other errors return the raw message.
-               If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+               If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                   Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                End If
                Return New MethodResult("Error Deleting 'Pack Job To Grader Drop' Record: " & ex.Message, ex)

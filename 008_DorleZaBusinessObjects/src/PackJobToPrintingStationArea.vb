@@ -806,10 +806,10 @@ Public Class PackJobToPrintingStationArea
 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode gets its message from
+                    ' A SqlException with this Number gets its message from
                     ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the
                     ' generic prefix.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         ret = New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         ret = New MethodResult("Error Deleting 'Pack Job To Printing Station Area' Record: " & ex.Message, ex)

@@ -672,9 +672,9 @@ Public Class PackStatus
         Catch ex As Exception
           'References in other tables can cause Delete to fail (Because of Db constraints)
           If TypeOf ex Is System.Data.SqlClient.SqlException Then
-            ' A SqlException with this ErrorCode gets the foreign key message built by
+            ' A SqlException with this Number gets the foreign key message built by
             ' CoreApplication; every other exception gets the generic message below.
-            If (CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060) Then
+            If (CType(ex, System.Data.SqlClient.SqlException).Number = 547) Then
               Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
           End If

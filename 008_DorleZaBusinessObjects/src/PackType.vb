@@ -1008,7 +1008,7 @@ Public Class PackType
 
         Catch ex As Exception
             If TypeOf ex Is SqlClient.SqlException Then
-                If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

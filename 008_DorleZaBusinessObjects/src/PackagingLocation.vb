@@ -845,9 +845,9 @@ Public Class PackagingLocation
 
       Return New MethodResult(IMethodResult.MethodResultStatus.Success)
     Catch ex As Exception
-      ' Only a SqlException with this ErrorCode is reported through the foreign-key message.
+      ' Only a SqlException with this Number is reported through the foreign-key message.
       ' Every other exception gets the generic delete message.
-      If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+      If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
       End If
       Return New MethodResult("Error Deleting 'Packaging Location' Record: " & ex.Message, ex)

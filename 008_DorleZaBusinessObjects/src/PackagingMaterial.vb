@@ -1461,9 +1461,9 @@ Public Class PackagingMaterial
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
                     Select Case True
-                        ' SqlExceptions with this ErrorCode are reported through the foreign-key
+                        ' SqlExceptions with this Number are reported through the foreign-key
                         ' constraint message. Every other exception gets the generic delete text.
-                        Case TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060
+                        Case TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         Case Else
                             Return New MethodResult("Error Deleting 'Packaging Material' Record: " & ex.Message, ex)

@@ -892,10 +892,10 @@ Public Class PackagingMaterialInventory
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is reported with the foreign-key
+                    ' A SqlException with this Number is reported with the foreign-key
                     ' constraint message; any other exception gets the generic message.
                     If TypeOf (ex) Is System.Data.SqlClient.SqlException Then
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -2293,7 +2293,7 @@ End Property
           ' SQL errors with this code get the message built by
           ' CoreApplication.CreateForeignKeyConstraintErrorMessage. Every other exception gets the
           ' generic message below.
-          If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           End If
           Return New MethodResult("Error Deleting 'Packaging Material Receipt' Record: " & ex.Message, ex)

@@ -1000,7 +1000,7 @@ Public Class PackagingMaterialReceiptMaterial
             ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the generic
             ' message below.
             If (TypeOf ex Is Data.SqlClient.SqlException) Then
-                If DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                     Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

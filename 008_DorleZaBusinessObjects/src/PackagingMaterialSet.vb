@@ -1363,9 +1363,9 @@ Public Class PackagingMaterialSet
                     If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.saDelete, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
-                    ' Only a SqlException with this ErrorCode gets the foreign key message.
+                    ' Only a SqlException with this Number gets the foreign key message.
                     ' Every other failure is wrapped with its raw message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Packaging Material Set' Record: " & ex.Message, ex)

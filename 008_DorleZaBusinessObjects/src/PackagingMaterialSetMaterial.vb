@@ -936,10 +936,10 @@ Public Class PackagingMaterialSetMaterial
             Return New MethodResult(MethodResultStatus.Success)
 
           Catch ex As Exception
-            ' A SqlException with this error code has its message reworded by
+            ' A SqlException with this error number has its message reworded by
             ' CreateForeignKeyConstraintErrorMessage. Any other exception is returned with its own
             ' message.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = &H80131904 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
               Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
               Return New MethodResult("Error Deleting 'Packaging Material Set Material' Record: " & ex.Message, ex)

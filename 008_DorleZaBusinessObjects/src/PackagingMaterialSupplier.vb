@@ -774,9 +774,9 @@ Public Class PackagingMaterialSupplier
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode gets the foreign-key message. Every other
+                    ' A SqlException with this Number gets the foreign-key message. Every other
                     ' exception gets the generic delete message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Packaging Material Supplier' Record: " & ex.Message, ex)

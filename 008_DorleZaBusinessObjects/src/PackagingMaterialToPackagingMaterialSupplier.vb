@@ -872,7 +872,7 @@ Public Class PackagingMaterialToPackagingMaterialSupplier
             Else
 
                 ' This error code indicates that the error is caused by a foreign key constraint error.
-                If sqlExc.ErrorCode = -2146232060 Then
+                If sqlExc.Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -796,7 +796,7 @@ Public Class PackagingMaterialToPackagingTag
                     If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.delete_item, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then    ' Foreign key constraint
+                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then    ' Foreign key constraint
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Packaging Material To Packaging Tag' Record: " + ex.Message, ex)

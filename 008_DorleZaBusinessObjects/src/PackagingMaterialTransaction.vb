@@ -815,7 +815,7 @@ Public Class PackagingMaterialTransaction
           Return New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
           If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso
-            DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           Else
             Return New MethodResult("Error Deleting 'Packaging Material Transaction' Record: " & ex.Message, ex)

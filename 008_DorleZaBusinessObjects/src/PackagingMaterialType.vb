@@ -627,7 +627,7 @@ Public Class PackagingMaterialType : Inherits Torvovia.Core.BaseBusinessClass
             'get the exact SQL error code
             If TypeOf (ex) Is System.Data.SqlClient.SqlException Then
                 'check for constraint error...
-                If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

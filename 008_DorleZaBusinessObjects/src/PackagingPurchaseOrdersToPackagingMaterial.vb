@@ -902,7 +902,7 @@ Public Class PackagingPurchaseOrdersToPackagingMaterial
 
                 Catch exc As Exception
                     ' Deal with SQL delete Exceptions
-                    If TypeOf exc Is SqlException AndAlso CType(exc, SqlException).ErrorCode = &H80131904 Then
+                    If TypeOf exc Is SqlException AndAlso CType(exc, SqlException).Number = 547 Then
                         retResult = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(exc.Message), exc)
                         Exit Try
                     End If

@@ -887,7 +887,7 @@ Public Class Packer
                 Catch ex As Exception
                     ' A SqlException with this error code gets the foreign key message. Any
                     ' other exception gets a generic message that includes its text.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Packer' Record: " & ex.Message, ex)

@@ -1052,7 +1052,7 @@ Imports DorleZa.Models
                     If TypeOf e Is SqlClient.SqlException Then
                         Dim sqlError As SqlClient.SqlException = e
                         'Foreign key constraint error occurred (e.g. record in use)
-                        If sqlError.ErrorCode = -2146232060 Then
+                        If sqlError.Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(e.Message), e)
                         End If
                     End If

@@ -664,10 +664,10 @@ Public Class PackingMode
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
             If TypeOf ex Is SqlClient.SqlException Then
-                ' A SqlException with this ErrorCode gets its message from
+                ' A SqlException with this Number gets its message from
                 ' CreateForeignKeyConstraintErrorMessage. All other exceptions fall through to the
                 ' generic message below.
-                If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, SqlClient.SqlException).Number = 547 Then
 
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If

@@ -762,7 +762,7 @@ Public Class PackoutReportFormat
             End If
             Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Return New Torvovia.Core.MethodResult("Error Deleting 'Packout Report Format' Record: " & ex.Message, ex)
         End Try
 

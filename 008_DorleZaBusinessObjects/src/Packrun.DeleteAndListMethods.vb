@@ -91,10 +91,10 @@ Partial Public Class Packrun
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
                     If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                        ' Only a SqlException with this ErrorCode gets the foreign-key
+                        ' Only a SqlException with this Number gets the foreign-key
                         ' message. Every other exception, SQL or not, falls through to the
                         ' generic message below.
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

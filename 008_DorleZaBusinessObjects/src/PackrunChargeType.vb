@@ -1440,7 +1440,7 @@ Public Class PackrunChargeType
                     Return (New MethodResult(IMethodResult.MethodResultStatus.Success))
                 Catch ex As Exception
                     If TypeOf ex Is SqlException Then
-                        If CType(ex, SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlException).Number = 547 Then
                             'Foreign Key conflict - supply user-friendly error message
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If

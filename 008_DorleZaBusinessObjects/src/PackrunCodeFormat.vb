@@ -644,10 +644,10 @@ Imports DorleZa.DapperObjects
                         If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         Return New MethodResult(MethodResultStatus.Successful)
                     Catch ex As Exception
-                        ' A SqlException with this ErrorCode has its message passed through the
+                        ' A SqlException with this Number has its message passed through the
                         ' foreign-key message builder. Any other failure is reported with the raw
                         ' exception message.
-                        If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         Else
                             Return New MethodResult("Error Deleting 'Packrun Code Format' Record: " & ex.Message, ex)

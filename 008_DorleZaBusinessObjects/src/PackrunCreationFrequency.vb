@@ -693,7 +693,7 @@ Public Class PackrunCreationFrequency
                     ' Exceptions matching this check are reported with the foreign-key constraint
                     ' message. Every other exception gets the generic delete message with its own
                     ' text.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Packrun Creation Frequency' Record: " & ex.Message, ex)

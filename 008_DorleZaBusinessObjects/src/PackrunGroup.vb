@@ -680,9 +680,9 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
         Catch ex As Exception
           If TypeOf ex Is System.Data.SqlClient.SqlException Then
-            ' Only a SqlException with this ErrorCode gets the foreign-key constraint message.
+            ' Only a SqlException with this Number gets the foreign-key constraint message.
             ' Every other exception gets the generic text below.
-            If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
               Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
           End If

@@ -770,7 +770,7 @@ Public Class PackrunGroupProductRate
                     ' SQL errors with this code are reworded through
                     ' CreateForeignKeyConstraintErrorMessage. Any other exception returns its
                     ' raw message.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Packrun Group Product Rate' Record: " & ex.Message, ex)

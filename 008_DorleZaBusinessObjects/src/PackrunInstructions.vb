@@ -857,9 +857,9 @@ Public Class PackrunInstructions
 
                 Catch ex As Exception
 
-                    ' A SqlException with this ErrorCode is reported with the foreign key
+                    ' A SqlException with this Number is reported with the foreign key
                     ' constraint message. Every other failure reports its raw message.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Packrun Instructions' Record: " & ex.Message, ex)

@@ -970,10 +970,10 @@ Public Class PackrunInvoicePackagingLine
 
 					Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 				Catch ex As Exception
-					' SqlExceptions with this ErrorCode are reported through
+					' SqlExceptions with this Number are reported through
 					' CreateForeignKeyConstraintErrorMessage. Every other exception gets the
 					' generic delete message with its own text.
-					If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+					If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					End If
 					Return New MethodResult("Error Deleting 'Packrun Invoice Packaging Line' Record: " & ex.Message, ex)

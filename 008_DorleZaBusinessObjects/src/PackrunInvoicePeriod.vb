@@ -1629,8 +1629,8 @@ Partial Public Class PackrunInvoicePeriod
             myResult = New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch e As Exception
             ' Deal with the exception if it was a violation of the foreign key constraint
-            If TypeOf e Is System.Data.SqlClient.SqlException AndAlso CType(e, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
-                ' Only a SqlException with this ErrorCode gets the foreign-key message. Every
+            If TypeOf e Is System.Data.SqlClient.SqlException AndAlso CType(e, System.Data.SqlClient.SqlException).Number = 547 Then
+                ' Only a SqlException with this Number gets the foreign-key message. Every
                 ' other exception gets the generic message with the class name.
                 Return New Torvovia.Core.MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(e.Message), e)
             Else

@@ -1029,10 +1029,10 @@ Partial Public Class PackrunInvoiceThroughputLine
 
         Catch ex As Exception
             If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                ' A SqlException whose ErrorCode equals this value has its message passed
+                ' A SqlException whose Number equals this value has its message passed
                 ' through the foreign key constraint formatter. Every other error is returned
                 ' with its raw message.
-                If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

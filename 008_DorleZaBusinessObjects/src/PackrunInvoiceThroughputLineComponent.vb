@@ -645,10 +645,10 @@ Imports System.ComponentModel.DataAnnotations
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch myException As Exception
-                    ' An SqlException with this ErrorCode is given the foreign-key message
+                    ' An SqlException with this Number is given the foreign-key message
                     ' from CreateForeignKeyConstraintErrorMessage. Every other exception gets
                     ' the generic delete message.
-                    If TypeOf myException Is SqlClient.SqlException AndAlso CType(myException, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf myException Is SqlClient.SqlException AndAlso CType(myException, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(myException.Message), myException)
                     End If
 

@@ -1061,7 +1061,7 @@ Public Class PackrunLabourUnit
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
                     ' Check if the error is due to a foreign key constraint.
-                    If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Packrun Labour Unit' Record: " & ex.Message, ex)

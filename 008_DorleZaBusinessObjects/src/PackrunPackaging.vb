@@ -767,7 +767,7 @@ Public Class PackrunPackaging
                     Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
                     If TypeOf (ex) Is System.Data.SqlClient.SqlException Then
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then 'Foreign Key Violation
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then 'Foreign Key Violation
                             Return New Torvovia.Core.MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

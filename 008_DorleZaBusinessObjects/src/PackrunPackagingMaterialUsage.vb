@@ -704,7 +704,7 @@ Public Class PackrunPackagingMaterialUsage
         Catch ex As Exception
           ' A SqlException with this error code is reported through the foreign-key message from
           ' CoreApplication. Every other exception gets the generic delete message.
-          If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           End If
           Return New MethodResult("Error Deleting 'Packrun Packaging Material Usage' Record: " & ex.Message, ex)

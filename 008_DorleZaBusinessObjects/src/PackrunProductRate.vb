@@ -922,7 +922,7 @@ Public Class PackrunProductRate
             End If
 
         Catch ex As SqlClient.SqlException
-            If ex.ErrorCode = -2146232060 Then
+            If ex.Number = 547 Then
                 myResult = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 myResult = New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

@@ -884,9 +884,9 @@ Public Class PackrunQcLot
                     Return (New MethodResult(IMethodResult.MethodResultStatus.Successful))
 
                 Catch ex As Exception
-                    ' SqlExceptions with this ErrorCode are reported with the foreign-key
+                    ' SqlExceptions with this Number are reported with the foreign-key
                     ' constraint message. Any other failure gets the generic delete message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return (New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex))
                     Else
                         Return New MethodResult("Error Deleting 'Packrun Qc Lot' Record: " & ex.Message, ex)

@@ -748,8 +748,8 @@ Public Class PackrunQcLotMarket
             End With
         Catch ex As Exception
             If (TypeOf (ex) Is SqlClient.SqlException) AndAlso
-                    CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
-                ' ErrorCode = -2146232060  Foreign key clash
+                    CType(ex, SqlClient.SqlException).Number = 547 Then
+                ' Number = 547  Foreign key clash
                 Result = New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Result = New Torvovia.Core.MethodResult("Error Deleting 'Packrun Qc Lot Market' Record: " & ex.Message, ex)

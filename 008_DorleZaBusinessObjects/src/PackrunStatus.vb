@@ -657,8 +657,8 @@ Public Overrides Property ConcurTimeStamp() As Byte()
                         ' Only a SqlException with this error code gets the foreign-key message
                         ' built by CoreApplication. Every other exception gets the general
                         ' message.
-                        Const FOREIGN_KEY_CONSTRAINT As Integer = -2146232060
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = FOREIGN_KEY_CONSTRAINT Then
+                        Const FOREIGN_KEY_CONSTRAINT As Integer = 547
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = FOREIGN_KEY_CONSTRAINT Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -855,7 +855,7 @@ Public Class PackrunToGrader
 
         Catch ex As Exception
 
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = &H80131904 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 ' SQL Server Constraint Violation - shared by all SQL Servers
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If

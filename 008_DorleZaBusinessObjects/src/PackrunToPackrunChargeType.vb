@@ -598,7 +598,7 @@ Imports System.Runtime.Serialization
         Catch ex As Exception
             ' SQL errors with this code are turned into a foreign-key constraint message. All
             ' other errors keep their own message.
-            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Packrun To Packrun Charge Type' Record: " & ex.Message, ex)

@@ -842,11 +842,11 @@ Imports System.ComponentModel.DataAnnotations
 
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     Catch ex As Exception
-                        ' A SqlException with this ErrorCode is reported through
+                        ' A SqlException with this Number is reported through
                         ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the
                         ' generic message below.
                         If TypeOf (ex) Is System.Data.SqlClient.SqlException _
-                        AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
 

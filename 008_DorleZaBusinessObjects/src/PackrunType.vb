@@ -754,8 +754,8 @@ Public Class PackrunType
 
                 Catch ex As Exception
                     Dim sqlEx As SqlException = TryCast(ex, SqlException)
-                    ' Check if constraint error (ErrorCode=-2146232060) and return friendly message
-                    If sqlEx IsNot Nothing AndAlso sqlEx.ErrorCode = -2146232060 Then
+                    ' Check if constraint error (Number=547) and return friendly message
+                    If sqlEx IsNot Nothing AndAlso sqlEx.Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Packrun Type' Record: " & ex.Message, ex)

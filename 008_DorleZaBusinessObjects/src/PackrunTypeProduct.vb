@@ -763,10 +763,10 @@ Public Class PackrunTypeProduct
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
-            ' A SqlException with this ErrorCode gets the foreign-key constraint message.
+            ' A SqlException with this Number gets the foreign-key constraint message.
             ' Every other error gets the generic message; either way it is returned as a
             ' result, not thrown.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Packrun Type Product' Record: " & ex.Message, ex)

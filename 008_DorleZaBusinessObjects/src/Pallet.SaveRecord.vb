@@ -540,7 +540,7 @@ Partial Public Class Pallet
                 Catch ex As Exception
                     ' SQL errors with this code get a foreign-key style message built from
                     ' ex.Message; all other errors get a generic one.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         methodResult = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         methodResult = New MethodResult("Error Deleting 'Pallet' Record: " & ex.Message, ex)

@@ -1559,12 +1559,12 @@ Public Class PalletCardFormat
                     End If
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' Only SqlExceptions with this ErrorCode get the foreign-key wording from
+                    ' Only SqlExceptions with this Number get the foreign-key wording from
                     ' CoreApplication. Every other exception gets the generic text with
                     ' ex.Message.
                     If TypeOf ex Is SqlClient.SqlException Then
-                        Select Case DirectCast(ex, SqlClient.SqlException).ErrorCode
-                            Case -2146232060
+                        Select Case DirectCast(ex, SqlClient.SqlException).Number
+                            Case 547
                                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End Select
                     End If

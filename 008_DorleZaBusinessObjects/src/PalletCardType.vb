@@ -627,10 +627,10 @@ Public Class PalletCardType
                     If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Remove, value)
                 Catch ex As Exception
                     If TypeOf ex Is SqlClient.SqlException Then
-                        ' A SqlException with this ErrorCode gets the foreign-key wording from
+                        ' A SqlException with this Number gets the foreign-key wording from
                         ' CoreApplication. Every other exception falls through to the generic
                         ' message.
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New Torvovia.Core.MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

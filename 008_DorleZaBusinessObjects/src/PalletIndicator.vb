@@ -814,10 +814,10 @@ Public Class PalletIndicator
                     Return New MethodResult(MethodResultStatus.Successful)
 
                 Catch ex As Exception
-                    ' SqlExceptions with this ErrorCode get the foreign-key wording from
+                    ' SqlExceptions with this Number get the foreign-key wording from
                     ' CoreApplication. Every other failure comes back with the raw exception
                     ' message.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Pallet Indicator' Record: " & ex.Message, ex)

@@ -1397,7 +1397,7 @@ Public Class PalletIndicatorType
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

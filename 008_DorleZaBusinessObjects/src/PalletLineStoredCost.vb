@@ -914,7 +914,7 @@ Partial Public Class PalletLineStoredCost
                 Catch ex As Exception
                     ' SQL exceptions with this error code go through the foreign-key message
                     ' builder. All other exceptions report the raw message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Pallet Line Stored Cost' Record: " & ex.Message, ex)

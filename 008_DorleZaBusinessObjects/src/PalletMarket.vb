@@ -602,7 +602,7 @@ Public Class PalletMarket
         Catch ex As System.Exception
             ' This SqlException error code is turned into the shared foreign-key message. Any
             ' other failure gets the generic delete message.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Pallet Market' Record: " & ex.Message, ex)

@@ -878,10 +878,10 @@ Partial Public Class PalletStatus
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
-            Const foreignKeyConstraintViolationNum As Integer = -2146232060 ' Delete statement conflicted with FK constraint
+            Const foreignKeyConstraintViolationNum As Integer = 547 ' Delete statement conflicted with FK constraint
             ' A matching SqlException is turned into the shared foreign-key message; any other
             ' exception keeps its own message. Both are returned, not thrown.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = foreignKeyConstraintViolationNum Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = foreignKeyConstraintViolationNum Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Pallet Status' Record: " & ex.Message, ex)

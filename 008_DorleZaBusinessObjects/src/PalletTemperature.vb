@@ -665,9 +665,9 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' SqlExceptions with this ErrorCode get the foreign-key wording from
+                    ' SqlExceptions with this Number get the foreign-key wording from
                     ' CoreApplication. Any other exception gets the generic message.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Pallet Temperature' Record: " & ex.Message, ex)

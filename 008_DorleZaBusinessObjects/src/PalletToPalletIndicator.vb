@@ -728,7 +728,7 @@ Imports System.Text
                 Dim sqlEx As SqlClient.SqlException = ex
                 ' This SqlException error code is turned into the foreign-key constraint
                 ' message. Any other exception gets the generic delete message below.
-                If sqlEx.ErrorCode = -2146232060 Then
+                If sqlEx.Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -815,8 +815,8 @@ Public Class PalletTreatment
                         ' Only a SqlException with this error code is reported through
                         ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the
                         ' generic message below.
-                        If CType(ex, SqlException).ErrorCode = -2146232060 Then
-                            'ErrCode	-2146232060
+                        If CType(ex, SqlException).Number = 547 Then
+                            'Number	547
                             Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 
                         End If

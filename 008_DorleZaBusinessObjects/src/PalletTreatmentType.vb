@@ -665,9 +665,9 @@ Imports DorleZa.Models
                End If
                Return (New MethodResult(IMethodResult.MethodResultStatus.Success))   'not a programme error if record is not found
             Catch ex As Exception
-               ' A SqlException with this ErrorCode is reported through the foreign key message
+               ' A SqlException with this Number is reported through the foreign key message
                ' helper, so the user sees which reference blocks the delete.
-               If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+               If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                   Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                Else
                   Return New MethodResult("Error Deleting 'Pallet Treatment Type' Record: " & ex.Message, ex)

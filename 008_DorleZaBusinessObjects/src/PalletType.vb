@@ -1676,7 +1676,7 @@ End Function
                 Catch ex As Exception
                     'Give the user a meaningful error message based on the exception message or inner exception message.
                     If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso _
-                       DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                       DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         'Create a friendlier message for the user when the delete fails due to a foreign key violation.
                         Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else

@@ -971,7 +971,7 @@ Public Class PalletiseMode
                     Catch ex As Exception
                         '-- Check for foreign key errors.
                         If TypeOf (ex) Is SqlClient.SqlException Then
-                            If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                            If CType(ex, SqlClient.SqlException).Number = 547 Then
                                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                             End If
                         End If

@@ -995,7 +995,7 @@ Partial Public Class PaymentAccount
 
             ' Check to see if the delete has failed because of a foreign key constraint error...
             If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso _
-               CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+               CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
 
                 ' ...Yes ForeignKey violation first occured in .NET v2.0, other versions of .NET will 
                 ' have a different number, hhhmmmmmm.

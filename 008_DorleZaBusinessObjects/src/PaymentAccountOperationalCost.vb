@@ -799,7 +799,7 @@ Public Class PaymentAccountOperationalCost
                     ' SqlExceptions carrying this error code are passed through
                     ' CoreApplication's foreign-key message. Any other exception returns the
                     ' generic delete error.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     strR = "Error Deleting '" & ClassNameToText & "' Record: " & ex.Message

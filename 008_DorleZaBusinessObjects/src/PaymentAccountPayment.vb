@@ -1131,7 +1131,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
                 End If
                 Return New MethodResult(IMethodResult.MethodResultStatus.OK)
             Catch ex As System.Exception
-                If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
                 Return New MethodResult(String.Concat("Error Deleting 'Payment Account Payment' Record: ", ex.Message), ex)

@@ -891,9 +891,9 @@ Public Class PaymentAccountPaymentLine
                     If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' SqlExceptions with this ErrorCode are reported through the foreign-key
+                    ' SqlExceptions with this Number are reported through the foreign-key
                     ' message helper. Any other failure gets the generic delete message.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Return New MethodResult("Error Deleting 'Payment Account Payment Line' Record: " & ex.Message, ex)
                 End Try
         End Select

@@ -964,11 +964,11 @@ Public Class PaymentAccountSubsidy
 					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
 					Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 				Catch ex As Exception
-					' A SqlException with this ErrorCode gets its message through
+					' A SqlException with this Number gets its message through
 					' CreateForeignKeyConstraintErrorMessage. Every other error gets the
 					' generic message.
 					If TypeOf (ex) Is SqlException Then
-						If DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+						If DirectCast(ex, SqlException).Number = 547 Then
 							Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 						End If
 					End If

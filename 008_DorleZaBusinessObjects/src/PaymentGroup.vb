@@ -761,7 +761,7 @@ Public Class PaymentGroup
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, value)
                     theResult = New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    If (TypeOf ex Is SqlException) AndAlso (CType(ex, SqlException).ErrorCode = &H80131904) Then
+                    If (TypeOf ex Is SqlException) AndAlso (CType(ex, SqlException).Number = 547) Then
                         theResult = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         theResult = New MethodResult("Error Deleting 'Payment Group' Record: " & ex.Message, ex)

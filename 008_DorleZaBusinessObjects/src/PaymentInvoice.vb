@@ -1101,7 +1101,7 @@ Public Property PaymentAdviceEmailed As Boolean
 		Catch ex As Exception
 			' A SqlException with this error code is reported through the shared foreign key
 			' message. Any other exception keeps its own text.
-			If TypeOf(ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+			If TypeOf(ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
 				Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 			Else
 				Return New MethodResult ("Error Deleting 'Payment Invoice' Record: " & ex.Message, ex)

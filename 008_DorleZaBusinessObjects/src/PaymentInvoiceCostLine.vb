@@ -1416,10 +1416,10 @@ Partial Public Class PaymentInvoiceCostLine
 
                 Catch ex As Exception
                     If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                        ' Only a SqlException with this exact ErrorCode gets the foreign-key
+                        ' Only a SqlException with this exact Number gets the foreign-key
                         ' wording from CoreApplication. Every other exception returns the generic
                         ' message with the exception attached.
-                        If DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

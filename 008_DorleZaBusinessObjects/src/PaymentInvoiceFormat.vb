@@ -682,7 +682,7 @@ Public Class PaymentInvoiceFormat
                     Return New MethodResult(MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then 'Sql Server "ForeignKey Violation" error
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then 'Sql Server "ForeignKey Violation" error
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Payment Invoice Format' Record: " & ex.Message, ex)

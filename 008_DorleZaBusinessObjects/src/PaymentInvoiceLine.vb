@@ -1623,10 +1623,10 @@ Public Class PaymentInvoiceLine
                         End If
                         Return New MethodResult(MethodResultStatus.Success)
                     Catch ex As Exception
-                        ' A SqlException with this ErrorCode is reported through CoreApplication's
+                        ' A SqlException with this Number is reported through CoreApplication's
                         ' foreign-key message builder. Every other exception becomes a generic
                         ' delete error with the exception attached.
-                        If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         Else
                             Return New MethodResult("Error Deleting 'Payment Invoice Line' Record: " & ex.Message, ex)

@@ -820,7 +820,7 @@ Required(ErrorMessage:="Code is required")> Public Property PaymentLevelCode As 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
                 Catch ex As Exception
-                    If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Payment Level' Record: " & ex.Message, ex)

@@ -1046,7 +1046,7 @@ Public Class PaymentMethod
 
                 Catch ex As Exception
                     If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult _
                                 (CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If

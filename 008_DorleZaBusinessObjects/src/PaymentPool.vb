@@ -1407,9 +1407,9 @@ Public Class PaymentPool
           Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
-          ' A SqlException whose ErrorCode equals this value is reported with the foreign-key
+          ' A SqlException whose Number equals this value is reported with the foreign-key
           ' constraint message. Every other exception gets the generic delete message.
-          If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           End If
           Return New MethodResult(String.Format("Error Deleting 'Payment Pool' Record: {0}", ex.Message), ex)

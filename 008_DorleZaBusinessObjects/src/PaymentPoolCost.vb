@@ -913,10 +913,10 @@ Imports Torvovia.Interfaces
 					Return New MethodResult(IMethodResult.MethodResultStatus.OK)
 				Catch ex As Exception
 					If TypeOf ex Is SqlException Then
-						' SqlExceptions with this ErrorCode get the message built by
+						' SqlExceptions with this Number get the message built by
 						' CoreApplication.CreateForeignKeyConstraintErrorMessage. Every other
 						' failure gets the generic text below.
-						If DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+						If DirectCast(ex, SqlException).Number = 547 Then
 							Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 						End If
 					End If

@@ -589,7 +589,7 @@ Public Class PaymentPoolCostMode
                 ' A SqlException with this error code is reported through
                 ' CreateForeignKeyConstraintErrorMessage. Every other exception, SQL or not, is
                 ' reported with its raw message below.
-                If CType(e, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(e, System.Data.SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(e.Message), e)
                 End If
             End If

@@ -682,7 +682,7 @@ Public Class PaymentPoolCustomer
 					Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
 				Catch ex As Exception
-					If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+					If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
 						' So.. foreign key constraint violation - can't delete.
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					End If

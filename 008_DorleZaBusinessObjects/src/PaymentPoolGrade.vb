@@ -621,7 +621,7 @@ Public Class PaymentPoolGrade
         Catch ex As Exception
             ' SQL exceptions with this error code are reported through the foreign-key
             ' constraint message. Anything else gets the generic delete message.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting '" + "Payment Pool Grade" + "' Record: " + ex.Message, ex)

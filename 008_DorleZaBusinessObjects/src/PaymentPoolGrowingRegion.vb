@@ -714,7 +714,7 @@ Public Class PaymentPoolGrowingRegion
 				Catch ex As Exception
 					' SQL errors that carry this error code get the foreign key constraint
 					' wording. Every other exception gets the generic delete message.
-					If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+					If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
 						Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 
 					Else

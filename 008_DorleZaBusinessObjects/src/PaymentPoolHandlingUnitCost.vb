@@ -970,10 +970,10 @@ Public Class PaymentPoolHandlingUnitCost
             If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
           Catch ex As Exception
-            ' A SqlException with exactly this ErrorCode gets the message from
+            ' A SqlException with exactly this Number gets the message from
             ' CreateForeignKeyConstraintErrorMessage. Any other exception gets the generic delete
             ' message.
-            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
               Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Payment Pool Handling Unit Cost' Record: " & ex.Message, ex)

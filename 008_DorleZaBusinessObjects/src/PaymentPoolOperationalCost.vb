@@ -821,10 +821,10 @@ Public Class PaymentPoolOperationalCost
             End With
 
         Catch ex As Exception
-            ' Only this exception type with this ErrorCode gets the message rewritten by
+            ' Only this exception type with this Number gets the message rewritten by
             ' CreateForeignKeyConstraintErrorMessage. Every other exception is wrapped with its
             ' raw message.
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = &H80131904 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 ' Foreign Key exception ... return a more user friendly error message
                 Dim strErrorMessage As String = CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message)
                 Return New MethodResult(strErrorMessage, ex)

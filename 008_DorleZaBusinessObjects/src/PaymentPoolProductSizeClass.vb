@@ -746,9 +746,9 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' Only a SqlException with this ErrorCode gets the foreign-key constraint
+                    ' Only a SqlException with this Number gets the foreign-key constraint
                     ' message. Every other failure gets the generic delete message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then 'This record is already referenced
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then 'This record is already referenced
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting '" & Me.ClassNameToText & "' Record: " & ex.Message, ex)

@@ -929,7 +929,7 @@ Partial Public Class PaymentPoolSundryCostType
                     End If
                     objResult = New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then 'must hack a constant value to reference this error number
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then 'must hack a constant value to reference this error number
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     objResult = New MethodResult("Error Deleting 'Payment Pool Sundry Cost Type' Record: " & ex.Message, ex)

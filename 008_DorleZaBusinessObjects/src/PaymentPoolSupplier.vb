@@ -887,7 +887,7 @@ Public Class PaymentPoolSupplier
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             Catch ex As Exception
                 ' This check might be better moved to the base class if implemented for all classes.
-                If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
                     ' Found on : http://sqlserver2000.databases.aspfaq.com/why-do-i-get-sql-server-error-547-instead-of-error-2627.html
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 Else

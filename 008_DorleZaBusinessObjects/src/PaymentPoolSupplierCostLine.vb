@@ -1126,10 +1126,10 @@ Public Class PaymentPoolSupplierCostLine
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' An SqlException with this ErrorCode is reported with the foreign key
+                    ' An SqlException with this Number is reported with the foreign key
                     ' message built by CoreApplication. Every other exception keeps its own
                     ' text. Both are returned, not thrown.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Payment Pool Supplier Cost Line' Record: " & ex.Message, ex)

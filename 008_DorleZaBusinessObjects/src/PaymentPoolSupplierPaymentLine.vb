@@ -1209,7 +1209,7 @@ Public Class PaymentPoolSupplierPaymentLine
                         ' One specific SqlException error code is turned into the
                         ' application's foreign key message. Every other exception returns its
                         ' own message text.
-                        If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                         Return New MethodResult("Error Deleting 'Payment Pool Supplier Payment Line' Record: " & ex.Message, ex)

@@ -662,9 +662,9 @@ Public Class PaymentPoolToPaymentPoolPivotOption
           If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
         Catch ex As System.Exception
           Dim sql As System.Data.SqlClient.SqlException = TryCast(ex, System.Data.SqlClient.SqlException)
-          ' Only a SqlException with this ErrorCode gets the foreign-key style message; every
+          ' Only a SqlException with this Number gets the foreign-key style message; every
           ' other exception gets the generic delete message.
-          If sql IsNot Nothing AndAlso sql.ErrorCode = -2146232060 Then
+          If sql IsNot Nothing AndAlso sql.Number = 547 Then
             Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           Else
             Return New Torvovia.Core.MethodResult("Error Deleting 'Payment Pool To Payment Pool Pivot Option' Record: " & ex.Message, ex)

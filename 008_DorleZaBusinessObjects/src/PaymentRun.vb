@@ -1000,9 +1000,9 @@ Public Property PaymentRunNumber() As String
            Catch ex As System.Exception
                'Check for a Foreign Key Constraint Error
                If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                   ' Only this ErrorCode value gets the foreign key message built by
+                   ' Only this Number value gets the foreign key message built by
                    ' CoreApplication. Every other failure reports the raw message.
-                   If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                   If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                        Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                    Else
                        Return New MethodResult("Error Deleting 'Payment Run' Record: " & ex.Message, ex)

@@ -744,7 +744,7 @@ Public Class PaymentRunClosingBalance
                     ' SqlExceptions with this error code are turned into the foreign key
                     ' constraint message. Every other failure gets the generic text with the
                     ' exception message.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Payment Run Closing Balance' Record: " & ex.Message, ex)

@@ -936,7 +936,7 @@ Public Class PaymentRunInternalSales
                     Return (New MethodResult(IMethodResult.MethodResultStatus.Successful))
                 Catch ex As Exception
                     'If it is of type Sqlexception - that will cause the delete to fail to this records being deleted. 
-                    If (TypeOf ex Is SqlException) AndAlso (DirectCast(ex, SqlException).ErrorCode = -2146232060) Then
+                    If (TypeOf ex Is SqlException) AndAlso (DirectCast(ex, SqlException).Number = 547) Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         'If an exception type other than an sqlexception then alerting the user of the failure to delete this record
                     Else

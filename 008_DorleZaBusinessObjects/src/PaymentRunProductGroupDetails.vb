@@ -791,7 +791,7 @@ Public Class PaymentRunProductGroupDetails
                     Catch ex As Exception
                         ' SqlExceptions with this error code get the foreign-key constraint
                         ' message. Any other failure gets the generic text including ex.Message.
-                        If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                         Return New MethodResult("Error Deleting 'Payment Run Product Group Details' Record: " & ex.Message, ex)

@@ -1148,7 +1148,7 @@ Public Overrides Property ConcurTimeStamp() As Byte()
           End If
         Catch ex As Exception
           ' try to format a foreign key constraint error reason to a nice message
-          If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+          If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           End If
           ' Something untoward happened - return an error construct

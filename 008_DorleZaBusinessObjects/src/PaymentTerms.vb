@@ -1012,7 +1012,7 @@ RadPropertyKey(TABLE_NAME,
 
                     ' The SqlException matching this error code gets the foreign-key message; any
                     ' other failure gets the generic message.
-                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Payment Terms' Record: " & ex.Message, ex)

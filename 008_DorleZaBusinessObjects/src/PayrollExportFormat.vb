@@ -763,7 +763,7 @@ Public Class PayrollExportFormat
 
                 Catch ex As Exception
 
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         ' Returns directly, so a SqlException with this error code gets the
                         ' foreign-key message, while every other exception gets the generic
                         ' one.

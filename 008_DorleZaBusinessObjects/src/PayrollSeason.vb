@@ -659,9 +659,9 @@ Public Class PayrollSeason
           If broadCastEvents Then Broadcast(zalbeRexAction.Delete, value)
           Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
-          ' SqlExceptions with this ErrorCode get the foreign-key constraint message. All other
+          ' SqlExceptions with this Number get the foreign-key constraint message. All other
           ' exceptions get the generic deletion message.
-          If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           End If
           Return New MethodResult("Error Deleting 'Payroll Season' Record: " & ex.Message, ex)

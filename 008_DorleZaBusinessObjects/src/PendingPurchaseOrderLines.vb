@@ -963,10 +963,10 @@ Public Class PendingPurchaseOrderLines  ' zalberex(1105)
                     Return New MethodResult(MethodResultStatus.Success)
 
                 Catch ex As System.Exception
-                    ' SqlExceptions with this ErrorCode get the foreign-key wording from
+                    ' SqlExceptions with this Number get the foreign-key wording from
                     ' CoreApplication. Every other exception, including other SqlExceptions,
                     ' gets the generic text with ex.Message appended.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Pending Purchase Order Lines' Record: " & ex.Message, ex)

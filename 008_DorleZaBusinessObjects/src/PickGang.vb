@@ -680,10 +680,10 @@ Public Class PickGang
           If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
-          ' Only a SqlException with this ErrorCode is reported through the foreign-key
+          ' Only a SqlException with this Number is reported through the foreign-key
           ' constraint message. Every other error gets the generic delete message with the
           ' exception text.
-          If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           Else
             Return New MethodResult("Error Deleting 'Pick Gang' Record: " & ex.Message, ex)

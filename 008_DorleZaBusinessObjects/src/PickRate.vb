@@ -663,9 +663,9 @@ Public Class PickRate
       If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
       Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
     Catch ex As Exception
-      ' A SqlException with this ErrorCode is reported through the foreign-key constraint message;
+      ' A SqlException with this Number is reported through the foreign-key constraint message;
       ' every other exception gets the generic delete message.
-      If TypeOf ex Is SqlException AndAlso (CType(ex, SqlException)).ErrorCode = -2146232060 Then
+      If TypeOf ex Is SqlException AndAlso (CType(ex, SqlException)).Number = 547 Then
         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
       Else
         Return New MethodResult("Error Deleting '" & "Pick Rate" & "' Record: " & ex.Message, ex)

@@ -615,9 +615,9 @@ Public Class PickType
             Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.Successful)
 
         Catch ex As Exception
-            ' A SqlException with this ErrorCode gets a foreign-key message built from the
+            ' A SqlException with this Number gets a foreign-key message built from the
             ' server text. Every other error gets the generic message.
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New Torvovia.Core.MethodResult("Error Deleting 'Pick Type' Record: " & ex.Message, ex)

@@ -895,7 +895,7 @@ Public Class Picker
                 Catch ex As Exception
                     ' Only this one SqlException error code is turned into the foreign-key
                     ' constraint message. Every other exception is reported with its raw message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Picker' Record: " & ex.Message, ex)

@@ -1573,8 +1573,8 @@ Imports DorleZa.Utils
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch SqlEx As SqlClient.SqlException
-            'Error Code -2146232060 designates a SQL Server foreign key constraint error (Error Code 547)
-            If SqlEx.ErrorCode = -2146232060 Then
+            'Error Code 547 designates a SQL Server foreign key constraint error (Error Code 547)
+            If SqlEx.Number = 547 Then
                 Dim oMethodResult As IMethodResult = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(SqlEx.Message), SqlEx)
                 Return oMethodResult
             Else

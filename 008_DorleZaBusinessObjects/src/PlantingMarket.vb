@@ -1035,7 +1035,7 @@ Public Class PlantingMarket
 
           ' Failures with this error code are reported through the foreign-key message builder;
           ' any other failure gets the generic delete text.
-          If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           End If
           Return New MethodResult("Error Deleting 'Planting Market' Record: " & ex.Message, ex)

@@ -811,7 +811,7 @@ Public Class PlantingStatus
         Catch ex As Exception
             ' A SqlException with this error code is turned into the application's foreign-key
             ' message. Every other failure gets the generic text with the exception attached.
-            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult(String.Concat("Error Deleting 'Planting Status' Record: ", ex.Message), ex)

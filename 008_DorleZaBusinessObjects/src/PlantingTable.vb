@@ -817,7 +817,7 @@ Public Overrides Property ConcurTimeStamp As Byte()
 
                 Catch ex As Exception
                     ' SQL Server error 547 = Foreign Key Violation Error
-                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Planting Table' Record: " & ex.Message, ex)

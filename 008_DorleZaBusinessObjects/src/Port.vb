@@ -907,7 +907,7 @@ Partial Public Class Port
                 Catch ex As Exception
                     ' This SqlException error code is turned into the framework's foreign-key
                     ' constraint message. Every other exception is reported with the raw message.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Port' Record: " & ex.Message, ex)

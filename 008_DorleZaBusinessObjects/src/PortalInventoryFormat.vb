@@ -717,7 +717,7 @@ Public Class PortalInventoryFormat
         Catch ex As Exception
             ' An SqlException with this error code is reworded as a foreign-key constraint
             ' message. Any other failure is returned with the raw exception text.
-            If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult( _
                     CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If

@@ -727,7 +727,7 @@ Public Class PricingPeriodType
         Catch sqlEx As SqlException
             ' SQL errors with this code get the foreign-key constraint message. Every other
             ' SQL error gets the generic text with the raw message.
-            If sqlEx.ErrorCode = -2146232060 Then
+            If sqlEx.Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(sqlEx.Message), sqlEx)
             End If
             Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & sqlEx.Message, sqlEx)

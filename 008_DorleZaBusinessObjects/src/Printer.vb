@@ -887,10 +887,10 @@ Public Class Printer
             End If
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
-            ' A SqlException whose ErrorCode matches this value is turned into the message from
+            ' A SqlException whose Number matches this value is turned into the message from
             ' CreateForeignKeyConstraintErrorMessage. Any other failure gets the generic message
             ' below.
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Printer' Record: " & ex.Message, ex)

@@ -707,7 +707,7 @@ Imports Torvovia.Core
                     ' A SqlException with this error code is reported through the foreign-key
                     ' message builder. Every other exception is reported with a generic delete
                     ' message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Printer Label Type Map' Record: " & ex.Message, ex)

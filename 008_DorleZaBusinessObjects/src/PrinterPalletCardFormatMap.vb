@@ -847,7 +847,7 @@ Public Class PrinterPalletCardFormatMap
             ' A SqlException with this error code gets its message reworded by CoreApplication.
             ' All other exceptions get the generic text below.
             If TypeOf ex Is SqlClient.SqlException Then
-                If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

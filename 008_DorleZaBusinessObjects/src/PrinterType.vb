@@ -1013,7 +1013,7 @@ Public Class PrinterType
 				Catch ex As Exception
 					' SQL errors with this code get the foreign key wording. Every other exception
 					' is wrapped with its message text.
-					If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = &H80131904 Then
+					If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
 						Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					Else
 						Return New MethodResult("Error Deleting 'Printer Type' Record: " & ex.Message, ex)

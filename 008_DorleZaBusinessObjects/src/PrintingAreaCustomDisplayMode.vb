@@ -710,10 +710,10 @@ Public Class PrintingAreaCustomDisplayMode
                     Return New MethodResult(IMethodResult.MethodResultStatus.Succeed)
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is turned into the application's
+                    ' A SqlException with this Number is turned into the application's
                     ' foreign-key message. Every other failure gets the generic text with the
                     ' exception's message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Printing Area Custom Display Mode' Record: " & ex.Message, ex)

@@ -569,7 +569,7 @@ Imports System.Text
                 Catch ex As Exception
                     ' A SqlException with this error code gets the shared foreign-key message. Any
                     ' other failure is reported with this class's own text and the exception.
-                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New Torvovia.Core.MethodResult("Error Deleting 'Printing Area Custom Display Mode Mapping Field Name' Record: " & ex.Message, ex)

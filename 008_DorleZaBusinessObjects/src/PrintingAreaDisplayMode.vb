@@ -670,10 +670,10 @@ Public Class PrintingAreaDisplayMode
                     End With
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
-                    ' Only a SqlException with this exact ErrorCode gets the foreign-key wording
+                    ' Only a SqlException with this exact Number gets the foreign-key wording
                     ' from CoreApplication. Every other failure gets the generic text with
                     ' ex.Message appended.
-                    If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Printing Area Display Mode' Record: " & ex.Message, ex)

@@ -1042,11 +1042,11 @@ Public Class PrintingAreaTileSize
       End If
 
     Catch ex As Exception
-      ' A SqlException with this ErrorCode gets its message built by
+      ' A SqlException with this Number gets its message built by
       ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the generic message
       ' below.
       If TypeOf ex Is Global.System.Data.SqlClient.SqlException Then
-        If DirectCast(ex, Global.System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+        If DirectCast(ex, Global.System.Data.SqlClient.SqlException).Number = 547 Then
           Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
         End If
       End If

@@ -1088,7 +1088,7 @@ Public Class PrintingStationArea
             End If
             Return New MethodResult(MethodResultStatus.Successful)
         Catch ex As Exception
-            If (TypeOf ex Is SqlException) AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+            If (TypeOf ex Is SqlException) AndAlso CType(ex, SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Printing Station Area' Record: " & ex.Message, ex)

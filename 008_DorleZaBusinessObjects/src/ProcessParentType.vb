@@ -620,10 +620,10 @@ Public Class ProcessParentType
         Catch ex As Exception
             If TypeOf ex Is SqlClient.SqlException Then
                 Dim sqlEx As SqlClient.SqlException = CType(ex, SqlClient.SqlException)
-                ' A SqlException with this ErrorCode gets its message from
+                ' A SqlException with this Number gets its message from
                 ' CreateForeignKeyConstraintErrorMessage. Every other failure gets the generic
                 ' text below.
-                If sqlEx.ErrorCode = -2146232060 Then
+                If sqlEx.Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -1046,7 +1046,7 @@ Imports Torvovia.Interfaces
         Catch ex As Exception
             ' A SqlException with this error code is reported through the shared foreign-key
             ' message. Any other failure gets the generic delete text with the exception message.
-            If TypeOf (ex) Is SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf (ex) Is SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Process Queue' Record: " & ex.Message, ex)

@@ -601,7 +601,7 @@ Partial Public Class ProcessStatus
       Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful)
 
     Catch ex As Exception
-      If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+      If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
         Return New Torvovia.Core.MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
       Else
         Return New Torvovia.Core.MethodResult("Error Deleting 'Process Status' Record: " & ex.Message, ex)

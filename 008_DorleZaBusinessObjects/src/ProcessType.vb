@@ -795,7 +795,7 @@ Public Class ProcessType
 
         Catch ex As Exception
             If TypeOf ex Is SqlClient.SqlException Then
-                If (DirectCast(ex, SqlClient.SqlException)).ErrorCode = -2146232060 Then
+                If (DirectCast(ex, SqlClient.SqlException)).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

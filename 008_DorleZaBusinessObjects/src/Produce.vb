@@ -736,10 +736,10 @@ Imports DorleZa.Interfaces
 					Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
 				Catch ex As Exception
-					' A SqlException with this ErrorCode is turned into the foreign-key
+					' A SqlException with this Number is turned into the foreign-key
 					' constraint message. Any other exception is reported with its raw
 					' message.
-					If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+					If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					End If
 					Return New MethodResult("Error Deleting 'Produce' Record: " & ex.Message, ex)

@@ -469,10 +469,10 @@ Partial Public Class Product
             If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.del, value)
             Return New MethodResult(IMethodResult.MethodResultStatus.OK)
         Catch ex As Exception
-            ' SqlExceptions with this ErrorCode are reported through the foreign-key conflict
+            ' SqlExceptions with this Number are reported through the foreign-key conflict
             ' message. Every other exception gets the generic message with the exception
             ' attached.
-            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Product' Record: " & ex.Message, ex)

@@ -688,7 +688,7 @@ End Function
                        ' A SqlException with this error code is reported through the foreign key
                        ' constraint message builder. Every other exception gets the generic
                        ' delete message.
-                       If sqlEx.ErrorCode = -2146232060 Then
+                       If sqlEx.Number = 547 Then
                            Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                        End If
                    End If

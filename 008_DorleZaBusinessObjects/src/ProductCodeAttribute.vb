@@ -556,8 +556,8 @@ Public Class ProductCodeAttribute
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
             If TypeOf (ex) Is System.Data.SqlClient.SqlException Then
-                If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
-                    'ex.ErrorCode == -2146232060, The record cannot be deleted.
+                If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
+                    'Number 547, The record cannot be deleted.
                     Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

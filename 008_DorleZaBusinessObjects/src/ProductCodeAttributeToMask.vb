@@ -862,7 +862,7 @@ Public Class ProductCodeAttributeToMask
                         ' Only this one SQL error code is rewritten into the foreign-key
                         ' constraint message. Every other exception falls through to the generic
                         ' delete error.
-                        If CType(ex, SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

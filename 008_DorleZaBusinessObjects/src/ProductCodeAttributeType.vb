@@ -1045,10 +1045,10 @@ Public Class ProductCodeAttributeType
 
 										Catch ex As Exception
 
-												' SQL errors with this ErrorCode are turned into a
+												' SQL errors with this Number are turned into a
 												' foreign key message by CoreApplication. All other
 												' errors get the generic prefix below.
-												If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+												If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
 
 														Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 

@@ -967,7 +967,7 @@ Public Class ProductCodeFieldType
                         ' Only this SqlException error code is turned into the foreign-key
                         ' constraint message. Every other exception gets the generic delete
                         ' message, and neither audit nor broadcast runs.
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -983,7 +983,7 @@ Partial Public Class ProductCodeMask
 
                 Catch ex As Exception
                     ' Report foreign key constraint violations with a readable message.
-                    If (TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060) Then
+                    If (TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547) Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return (New MethodResult("Error Deleting 'Product Code Mask' Record: " & ex.Message, ex))

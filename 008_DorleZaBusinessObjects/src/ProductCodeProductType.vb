@@ -605,7 +605,7 @@ Public Class ProductCodeProductType
 		    Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
 	    Catch ex As System.Exception
-		    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = &H80131904 Then
+		    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                    Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                End If
 		    Return New MethodResult("Error Deleting 'Product Code Product Type' Record: " & ex.Message, ex)

@@ -838,7 +838,7 @@ Public Class ProductColour
                 Catch ex As Exception
                     Dim SqlEx As System.Data.SqlClient.SqlException
                     SqlEx = TryCast(ex, System.Data.SqlClient.SqlException)
-                    If SqlEx IsNot Nothing AndAlso SqlEx.ErrorCode = -2146232060 Then
+                    If SqlEx IsNot Nothing AndAlso SqlEx.Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting " & "'" & ClassNameToText & "'" & " Record: " & ex.Message, ex)

@@ -718,7 +718,7 @@ Public Class ProductExternalMapping
 
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
-            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Product External Mapping' Record: " & ex.Message, ex)

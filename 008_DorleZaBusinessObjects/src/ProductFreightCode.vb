@@ -509,7 +509,7 @@ Public Overrides Sub Clone()
             If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.delete, value)
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
           Catch ex As Exception
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
               'foreign key constraint - use intelligent message 
               Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else

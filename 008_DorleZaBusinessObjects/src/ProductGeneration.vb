@@ -694,9 +694,9 @@ Public Class ProductGeneration
                     Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
 
                 Catch ex As Exception
-                    ' A SqlException carrying this ErrorCode gets the foreign-key wording from
+                    ' A SqlException carrying this Number gets the foreign-key wording from
                     ' CoreApplication. Any other failure gets the generic message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Product Generation' Record: " & ex.Message, ex)

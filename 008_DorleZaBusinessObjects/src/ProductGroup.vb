@@ -711,7 +711,7 @@ Imports DorleZa.Interfaces
             Catch ex As Exception
                 ' SqlExceptions with this error code are turned into the shared foreign-key
                 ' constraint message. All other errors are reported with the raw exception text.
-                If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 Else
                     Return New MethodResult("Error Deleting 'Product Group' Record: " & ex.Message, ex)

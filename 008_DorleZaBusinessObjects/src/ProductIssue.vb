@@ -1431,7 +1431,7 @@ Public Class ProductIssue
 
                 Catch ex As Exception
 
-                    If (TypeOf (ex) Is System.Data.SqlClient.SqlException) AndAlso (CType(ex, System.Data.SqlClient.SqlException).ErrorCode = &H80131904) Then
+                    If (TypeOf (ex) Is System.Data.SqlClient.SqlException) AndAlso (CType(ex, System.Data.SqlClient.SqlException).Number = 547) Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
 

@@ -893,7 +893,7 @@ Public Class ProductIssueLine
                         If TypeOf (ex) Is SqlClient.SqlException Then
                             Dim sqlEx As SqlClient.SqlException
                             sqlEx = CType(ex, SqlClient.SqlException)
-                            If sqlEx.ErrorCode = -2146232060 Then
+                            If sqlEx.Number = 547 Then
                                 Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                             Else
                                 Return New MethodResult("Error Deleting 'Product Issue Line' Record: " + ex.Message, ex)

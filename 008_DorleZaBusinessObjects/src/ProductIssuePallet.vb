@@ -1163,9 +1163,9 @@ Imports System.Runtime.Serialization
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
                 Catch ex As Exception
-                    ' Only SqlExceptions with this ErrorCode get the foreign-key wording;
+                    ' Only SqlExceptions with this Number get the foreign-key wording;
                     ' every other failure returns the raw exception message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Product Issue Pallet' Record: " & ex.Message, ex)

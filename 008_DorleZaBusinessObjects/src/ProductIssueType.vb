@@ -842,9 +842,9 @@ Imports System.Runtime.Serialization
 
           If TypeOf (ex) Is SqlException Then
             Dim sqlEx As SqlClient.SqlException = CType(ex, SqlException)
-            ' Only a SqlException with this ErrorCode is turned into the foreign-key message.
+            ' Only a SqlException with this Number is turned into the foreign-key message.
             ' Every other failure falls through to the generic message below.
-            If sqlEx.ErrorCode = -2146232060 Then
+            If sqlEx.Number = 547 Then
               Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
           End If

@@ -907,7 +907,7 @@ Public Class ProductOwner
 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Ok)
                 Catch ex As Exception
-                    If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then   'Foreign key constraint violation
+                    If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then   'Foreign key constraint violation
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Product Owner' Record: " & ex.Message, ex)

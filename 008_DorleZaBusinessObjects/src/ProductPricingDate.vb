@@ -910,7 +910,7 @@ Public Class ProductPricingDate
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch SQLExcep As SqlException
-                    If SQLExcep.ErrorCode = -2146232060 Then
+                    If SQLExcep.Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(SQLExcep.Message), SQLExcep)
                     End If
                     Return New MethodResult("Error Deleting 'Product Pricing Date' Record: " & SQLExcep.Message, SQLExcep)

@@ -891,7 +891,7 @@ Public Class ProductRecall
                 Catch ex As Exception
                     ' SQL errors carrying this error code are turned into the shared
                     ' foreign-key message. Every other exception returns its own text.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Product Recall' Record: " & ex.Message, ex)

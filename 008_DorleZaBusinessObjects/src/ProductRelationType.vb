@@ -895,9 +895,9 @@ Public Class ProductRelationType
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
         Catch ex As Exception
             If (TypeOf ex Is SqlClient.SqlException) Then
-                ' Only SqlExceptions with this ErrorCode get the foreign-key wording. Every
+                ' Only SqlExceptions with this Number get the foreign-key wording. Every
                 ' other exception falls through to the generic delete message.
-                If (CType(ex, SqlClient.SqlException).ErrorCode = -2146232060) Then
+                If (CType(ex, SqlClient.SqlException).Number = 547) Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -1419,10 +1419,10 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                 Catch ex As Exception
 
                     If TypeOf ex Is SqlClient.SqlException Then
-                        ' A SqlException with this ErrorCode gets its message reworded by
+                        ' A SqlException with this Number gets its message reworded by
                         ' CreateForeignKeyConstraintErrorMessage. Any other exception falls
                         ' through to the generic message below.
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

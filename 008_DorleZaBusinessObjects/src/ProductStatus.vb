@@ -680,7 +680,7 @@ Public Class ProductStatus : Inherits BaseBusinessClass
 
         Catch ex As Exception
             'handle the foreign key constraint
-            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 
             'general result if there is no foreign key constraint error
             Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

@@ -1086,7 +1086,7 @@ Partial Public Class ProductToCustomer
 
         Catch ex As Exception
 
-            ' Only a SqlException with the one ErrorCode tested below gets the constraint
+            ' Only a SqlException with the one Number tested below gets the constraint
             ' message from CoreApplication. Every other exception, SQL or not, falls through
             ' to the generic message.
             Dim message As String
@@ -1094,7 +1094,7 @@ Partial Public Class ProductToCustomer
             ' Check to see if the exception is thrown from a sql exception
             If TypeOf ex Is SqlClient.SqlException Then
                 ' Check if the error is a CONSTRAINT error.
-                If DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If DirectCast(ex, SqlClient.SqlException).Number = 547 Then
 
                     ' Create a custom error message for the user
                     message = CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message)

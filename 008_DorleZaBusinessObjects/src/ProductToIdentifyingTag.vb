@@ -678,9 +678,9 @@ Public Class ProductToIdentifyingTag
           End If
           Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
         Catch ex As Exception
-          ' SqlExceptions with this ErrorCode are reported using the foreign-key constraint
+          ' SqlExceptions with this Number are reported using the foreign-key constraint
           ' message. Every other failure gets the generic delete message.
-          If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           Else
             Return New MethodResult("Error Deleting 'Product To Identifying Tag' Record: " & ex.Message, ex)

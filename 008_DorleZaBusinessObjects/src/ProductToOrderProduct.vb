@@ -926,9 +926,9 @@ Public Class ProductToOrderProduct
      Catch ex As Exception
        Dim exSql As SqlException
        If TypeOf ex Is SqlException Then exSql = CType(ex, SqlException)
-       ' A SqlException with this ErrorCode is reported through the foreign-key constraint
+       ' A SqlException with this Number is reported through the foreign-key constraint
        ' message builder. Every other failure gets the generic message.
-       If TypeOf ex Is SqlException AndAlso exSql.ErrorCode = -2146232060 Then
+       If TypeOf ex Is SqlException AndAlso exSql.Number = 547 Then
          Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
        End If
        Return New MethodResult("Error Deleting 'Product To Order Product' Record: " & ex.Message, ex)

@@ -877,9 +877,9 @@ Public Class ProductToPalletType
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' Only a SqlException with this exact ErrorCode is turned into the foreign-key
+                    ' Only a SqlException with this exact Number is turned into the foreign-key
                     ' message. Any other failure gets the generic text with ex.Message appended.
-                    If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Product To Pallet Type' Record: " + ex.Message, ex)

@@ -925,9 +925,9 @@ Public Class ProductToPalletTypeFacilityToMaterialSet
 
                 Catch ex As System.Data.SqlClient.SqlException
 
-                    ' Only a SqlException with this ErrorCode is reported with the foreign-key
+                    ' Only a SqlException with this Number is reported with the foreign-key
                     ' message. Any other SqlException gets the generic text below.
-                    If ex.ErrorCode = -2146232060 Then
+                    If ex.Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Product To Pallet Type Facility To Material Set' Record: " & ex.Message, ex)

@@ -804,8 +804,8 @@ Public Class ProductToSubProduct
                 Catch ex As Exception
                     ' Catch foreign key constraint error and convert into a MethodResult message...
                     If TypeOf ex Is SqlClient.SqlException AndAlso _
-                        (CType(ex, SqlClient.SqlException)).ErrorCode = -2146232060 Then
-                        ' Reached only for a SqlException with this ErrorCode. Every other
+                        (CType(ex, SqlClient.SqlException)).Number = 547 Then
+                        ' Reached only for a SqlException with this Number. Every other
                         ' exception, SQL or not, gets the generic text below.
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If

@@ -1026,7 +1026,7 @@ Public Class ProductionPlan
         Catch ex As Exception
             Dim sqlEx As SqlClient.SqlException = TryCast(ex, SqlClient.SqlException)
             'Check to see if error was due to a failed delete constraint.
-            If (sqlEx IsNot Nothing AndAlso sqlEx.ErrorCode = -2146232060) Then
+            If (sqlEx IsNot Nothing AndAlso sqlEx.Number = 547) Then
                 oMethRes = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 oMethRes = New MethodResult("Error Deleting 'Production Plan' Record: " & ex.Message, ex)

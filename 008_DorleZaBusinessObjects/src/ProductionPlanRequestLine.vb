@@ -1262,7 +1262,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
         ' message. Every other failure gets the generic message below with the exception
         ' attached.
         If TypeOf ex Is SqlClient.SqlException Then
-          If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+          If CType(ex, SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           End If
         End If

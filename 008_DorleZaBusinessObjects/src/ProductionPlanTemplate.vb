@@ -1040,7 +1040,7 @@ Partial Public Class ProductionPlanTemplate
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return (New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex))
                     End If
                     Return (New MethodResult("Error Deleting 'Production Plan Template' Record: " & ex.Message, ex))

@@ -916,10 +916,10 @@ Public Class ProductionPlanTemplateToGrader
             Return New MethodResult(IMethodResult.MethodResultStatus.OK)
 
         Catch ee As Exception
-            ' SqlExceptions with this ErrorCode get their message from
+            ' SqlExceptions with this Number get their message from
             ' CreateForeignKeyConstraintErrorMessage. Any other exception is wrapped with the
             ' generic delete text.
-            If TypeOf ee Is SqlClient.SqlException AndAlso DirectCast(ee, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ee Is SqlClient.SqlException AndAlso DirectCast(ee, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ee.Message), ee)
             End If
             Return New MethodResult("Error Deleting 'Production Plan Template To Grader' Record: " & ee.Message, ee)

@@ -665,10 +665,10 @@ Public Class ProductionPlanToGrader
                         Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
                     Catch ex As Exception
                         If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                            ' SqlExceptions with this ErrorCode get their message rewritten by
+                            ' SqlExceptions with this Number get their message rewritten by
                             ' CreateForeignKeyConstraintErrorMessage. Every other exception,
                             ' including other SQL errors, gets the generic delete message.
-                            If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                            If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                                 Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                             End If
                         End If

@@ -516,7 +516,7 @@ Public Class ProductionPlanToOrderLine
                     ' failure, SQL or not, gets the generic text.
                     If TypeOf e Is SqlClient.SqlException Then
                         'Foreign Key Constrains in ERROR
-                        If CType(e, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(e, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(e.Message), e)
                         End If
                     End If

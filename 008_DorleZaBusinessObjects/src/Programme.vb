@@ -885,7 +885,7 @@ Public Overrides Property ConcurTimeStamp() As Byte()
                     End With
 
                 Catch ex As System.Exception
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         ' SQL Server Error - DELETE statement conflicted with REFERENCE constraint.
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else

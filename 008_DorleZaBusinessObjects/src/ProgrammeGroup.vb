@@ -781,10 +781,10 @@ Public Class ProgrammeGroup
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
         Catch ex As Exception
-            ' This SqlException ErrorCode is turned into the foreign-key constraint message. Other
+            ' This SqlException Number is turned into the foreign-key constraint message. Other
             ' SQL errors get the generic text with ex.Message appended.
             If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
                 Return New MethodResult("Error Deleting 'Programme Group' Record: " & ex.Message, ex)

@@ -741,11 +741,11 @@ Partial	 Public Class Promotion
 
                 Catch ex As Exception
 
-                    ' A SqlException with this ErrorCode is turned into the message from
+                    ' A SqlException with this Number is turned into the message from
                     ' CreateForeignKeyConstraintErrorMessage. Any other exception gets the generic
                     ' text with ex.Message appended.
                     If TypeOf (ex) Is SqlClient.SqlException Then
-                        If DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -816,10 +816,10 @@ Public Class ProrateChargeMethod
         Catch ex As Exception
             If TypeOf (ex) Is SqlClient.SqlException Then
                 Dim sqlEx As SqlClient.SqlException = CType(ex, SqlClient.SqlException)
-                ' An exception with this ErrorCode gets its message built by
+                ' An exception with this Number gets its message built by
                 ' CreateForeignKeyConstraintErrorMessage. Any other exception falls through to
                 ' the generic message below.
-                If sqlEx.ErrorCode = -2146232060 Then
+                If sqlEx.Number = 547 Then
                     'This error can only be shown to the user in english so don't bother loading the text from the database.
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If

@@ -1338,10 +1338,10 @@ Public Class PurchaseOrder
 
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     Catch ex As Exception
-                        ' Only a SqlException carrying this ErrorCode gets the foreign-key
+                        ' Only a SqlException carrying this Number gets the foreign-key
                         ' constraint wording. Any other failure is reported with the generic
                         ' delete message.
-                        If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         Else
                             Return New MethodResult(String.Concat("Error Deleting '", ClassNameToText, "' Record: ", ex.Message), ex)

@@ -809,10 +809,10 @@ Public Class PurchaseOrderGroup
       memMethodResult = New MethodResult(IMethodResult.MethodResultStatus.Passed)
 
     Catch ex As Exception
-      ' SqlExceptions with this ErrorCode are reported through
+      ' SqlExceptions with this Number are reported through
       ' CreateForeignKeyConstraintErrorMessage. All other exceptions get the generic message
       ' below.
-      If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = CInt(&H80131904) Then
+      If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
       End If
 

@@ -695,7 +695,7 @@ Public Class PurchaseOrderHandlingUnitSummary : Inherits BaseBusinessClass
         Catch ex As Exception
             ' A SqlException with this error code gets its message from the foreign-key constraint
             ' message builder. Every other exception gets a generic delete message.
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Purchase Order Handling Unit Summary' Record: " & ex.Message, ex)

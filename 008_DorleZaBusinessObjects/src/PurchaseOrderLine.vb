@@ -1130,7 +1130,7 @@ Public Class PurchaseOrderLine
 					Return New MethodResult(IMethodResult.MethodResultStatus.OK)
 				Catch ex As Exception
 					If TypeOf (ex) Is SqlClient.SqlException Then
-						If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+						If CType(ex, SqlClient.SqlException).Number = 547 Then
 							' Foreign Key constraint has been violated
 							Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 						End If

@@ -857,7 +857,7 @@ Public Class PurchaseOrderPalletSummary
       Catch ex As SqlClient.SqlException
         ' This SqlException error code is reported through the shared foreign-key constraint
         ' message. Any other SqlException gets the generic delete text.
-        If ex.ErrorCode = -2146232060 Then
+        If ex.Number = 547 Then
           Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
         Else
           Return New MethodResult("Error Deleting 'Purchase Order Pallet Summary' Record: " & ex.Message, ex)

@@ -998,7 +998,7 @@ Public Class PurchaseOrderSundryCost
                         End If
                         Return New Core.MethodResult(IMethodResult.MethodResultStatus.Success)
                     Catch ex As Exception
-                        If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then 'The SqlException for a foreign key violation
+                        If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then 'The SqlException for a foreign key violation
                             Return New Core.MethodResult(Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                         Return New Core.MethodResult("Error Deleting 'Purchase Order Sundry Cost' Record: " & ex.Message, ex)

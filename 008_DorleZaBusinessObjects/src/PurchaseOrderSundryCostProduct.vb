@@ -701,7 +701,7 @@ Public Class PurchaseOrderSundryCostProduct
                         ' SqlExceptions with this error code get the foreign key constraint
                         ' wording. Every other failure returns its raw message with a fixed
                         ' prefix.
-                        If CType(ex, SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

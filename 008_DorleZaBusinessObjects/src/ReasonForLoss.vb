@@ -821,10 +821,10 @@ Public Class ReasonForLoss
 
             Return New MethodResult(MethodResultStatus.Successful)
         Catch ex As System.Exception
-            ' SqlExceptions with this ErrorCode get the foreign-key constraint message, so a
+            ' SqlExceptions with this Number get the foreign-key constraint message, so a
             ' reason still referenced elsewhere gives a readable error instead of the raw
             ' text.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Reason For Loss' Record: " & ex.Message, ex)

@@ -844,7 +844,7 @@ Public Class Region
 
 						Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 					Catch ex As Exception
-						If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+						If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
 							' FKey Violation
 							Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 						Else

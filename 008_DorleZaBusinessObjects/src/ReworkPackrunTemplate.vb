@@ -725,9 +725,9 @@ Public Class ReworkPackrunTemplate
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, value)
                     result = New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' SqlExceptions with this ErrorCode get a foreign-key message built by
+                    ' SqlExceptions with this Number get a foreign-key message built by
                     ' CoreApplication; any other exception reports its raw message.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = CInt(-2146232060) Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Dim message As String = CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message)
                         result = New MethodResult(message, ex)
                     Else

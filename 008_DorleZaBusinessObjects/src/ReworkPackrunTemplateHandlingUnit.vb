@@ -728,9 +728,9 @@ Public Class ReworkPackrunTemplateHandlingUnit
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
-            ' A SqlException with this ErrorCode gets its message through the foreign-key message
+            ' A SqlException with this Number gets its message through the foreign-key message
             ' builder. Every other failure gets the generic delete message.
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = CInt(-2146232060) Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

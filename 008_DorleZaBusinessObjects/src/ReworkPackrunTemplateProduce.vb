@@ -785,10 +785,10 @@ Select Case mSysArgs.ClientType
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
             Catch myErr As Exception
-                ' Only a SqlException with this exact ErrorCode gets the foreign-key message from
+                ' Only a SqlException with this exact Number gets the foreign-key message from
                 ' CoreApplication. Every other failure falls through to the generic message below.
                 If TypeOf myErr Is System.Data.SqlClient.SqlException Then
-                    If CType(myErr, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If CType(myErr, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(myErr.Message), myErr)
                     End If
                 End If

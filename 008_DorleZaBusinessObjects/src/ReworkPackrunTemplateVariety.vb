@@ -1045,7 +1045,7 @@ Public Class ReworkPackrunTemplateVariety
                     Return New MethodResult(IMethodResult.MethodResultStatus.Ok)
 
                 Catch ex As Exception
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Rework Packrun Template Variety' Record: " & ex.Message, ex)

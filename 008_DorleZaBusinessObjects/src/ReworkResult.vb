@@ -717,7 +717,7 @@ Public Class ReworkResult : Inherits BaseBusinessClass
                     ' SqlExceptions with this error code go through the foreign-key message
                     ' helper; every other failure gets the generic text with the exception
                     ' message.
-                    If TypeOf Ex Is System.Data.SqlClient.SqlException AndAlso CType(Ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf Ex Is System.Data.SqlClient.SqlException AndAlso CType(Ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(Ex.Message), Ex)
                     Else
                         Return New MethodResult("Error Deleting 'Rework Result' Record: " & Ex.Message, Ex)

@@ -820,11 +820,11 @@ Public Class ReworkRunLabourUnits
                     Return New MethodResult(IMethodResult.MethodResultStatus.OK)
 
                 Catch ex As Exception
-                    ' Only a SqlException with this ErrorCode is turned into the message built by
+                    ' Only a SqlException with this Number is turned into the message built by
                     ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the
                     ' generic message.
                     If TypeOf ex Is SqlException Then
-                        If DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                        If DirectCast(ex, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -962,7 +962,7 @@ Public Class ReworkRunPack
                Catch expApp As Exception
                    ' Foreign key violations get a dedicated message built from the server text.
                    ' All other failures are reported with the raw exception message.
-                   If TypeOf expApp Is SqlException AndAlso CType(expApp, SqlException).ErrorCode = -2146232060 Then     '  Error 547 (Foreign key constraint)
+                   If TypeOf expApp Is SqlException AndAlso CType(expApp, SqlException).Number = 547 Then     '  Error 547 (Foreign key constraint)
                        Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(expApp.Message), expApp)
                    Else
 					Return New MethodResult("Error Deleting '" & "Rework Run Pack" & "' Record: " & expApp.Message, expApp)

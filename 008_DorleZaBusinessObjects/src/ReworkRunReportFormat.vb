@@ -835,10 +835,10 @@ Public Class ReworkRunReportFormat : Inherits BaseBusinessClass
             If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.delete, value)
             Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Passed)
         Catch ex As Exception
-            ' SqlExceptions with this ErrorCode go through the foreign-key constraint message
+            ' SqlExceptions with this Number go through the foreign-key constraint message
             ' builder. All other exceptions get a generic message that includes the exception
             ' text.
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New Torvovia.Core.MethodResult("Error Deleting 'Rework Run Report Format' Record: " & ex.Message, ex)

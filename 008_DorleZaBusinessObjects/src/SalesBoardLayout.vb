@@ -822,9 +822,9 @@ Public Class SalesBoardLayout
         Catch ex As Exception
 
             If TypeOf ex Is SqlClient.SqlException Then
-                ' Only a SqlException with this exact ErrorCode gets the foreign-key message.
+                ' Only a SqlException with this exact Number gets the foreign-key message.
                 ' Every other failure is reported with the generic text plus ex.Message.
-                If (CType(ex, SqlClient.SqlException).ErrorCode = -2146232060) Then
+                If (CType(ex, SqlClient.SqlException).Number = 547) Then
                     Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

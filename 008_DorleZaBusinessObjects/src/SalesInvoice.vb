@@ -848,12 +848,12 @@ Public Class SalesInvoice
                         If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     Catch ex As Exception
-                        ' Only a SqlException with exactly this ErrorCode gets the message
+                        ' Only a SqlException with exactly this Number gets the message
                         ' built by CreateForeignKeyConstraintErrorMessage. Every other
                         ' failure, including other SqlExceptions, gets the generic message
                         ' below.
                         If TypeOf (ex) Is SqlClient.SqlException Then
-                            If DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                            If DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                                 Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                             End If
                         End If

@@ -884,7 +884,7 @@ Public Class SalesInvoiceFile
                     ' When the SqlException carries this error code, its message is passed to
                     ' CoreApplication.CreateForeignKeyConstraintErrorMessage. Every other
                     ' exception is returned with the generic prefix below.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
 

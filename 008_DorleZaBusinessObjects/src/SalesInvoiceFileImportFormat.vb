@@ -583,7 +583,7 @@ Public Class SalesInvoiceFileImportFormat
         Catch ex As Exception
             ' Only SQL errors with this error code get the foreign-key wording from
             ' CoreApplication; everything else gets the generic delete message.
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Sales Invoice File Import Format' Record: " & ex.Message, ex)

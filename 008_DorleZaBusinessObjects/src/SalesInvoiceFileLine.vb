@@ -927,7 +927,7 @@ Public Class SalesInvoiceFileLine
                 Catch myException As Exception
                     If TypeOf (myException) Is SqlClient.SqlException Then
                         Dim sqlEx = DirectCast(myException, SqlClient.SqlException)
-                        If sqlEx.ErrorCode = -2146232060 Then
+                        If sqlEx.Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(myException.Message), myException)
                         End If
                     End If

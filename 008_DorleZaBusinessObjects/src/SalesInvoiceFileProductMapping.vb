@@ -588,7 +588,7 @@ Imports Torvovia.Interfaces
       ' Foreign key conflicts get a friendlier message through CoreApplication. All other errors
       ' carry the raw exception message.
       If TypeOf (exp) Is SqlClient.SqlException Then
-        If CType(exp, SqlClient.SqlException).ErrorCode = -2146232060 Then
+        If CType(exp, SqlClient.SqlException).Number = 547 Then
           Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(exp.Message), exp)
         End If
       End If

@@ -939,7 +939,7 @@ Imports Torvovia.Interfaces
                     ' Only a SqlException with this error code gets the foreign-key wording. Any
                     ' other exception returns the general delete error with the exception
                     ' attached.
-                    If TypeOf exc Is SqlClient.SqlException AndAlso DirectCast(exc, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf exc Is SqlClient.SqlException AndAlso DirectCast(exc, SqlClient.SqlException).Number = 547 Then
 
                         Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(exc.Message), exc)
 

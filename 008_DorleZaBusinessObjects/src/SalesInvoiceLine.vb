@@ -886,7 +886,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
 
 	Catch ex As Exception
 		If TypeOf ex Is System.Data.SqlClient.SqlException Then
-			If DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+			If DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
 				'A foreign key constriant error
 				Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 			End If

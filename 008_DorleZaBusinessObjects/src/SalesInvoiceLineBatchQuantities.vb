@@ -855,7 +855,7 @@ Public Class SalesInvoiceLineBatchQuantities
 
                 Catch SqlEx As SqlClient.SqlException
 
-                    If SqlEx.ErrorCode = -2146232060 Then
+                    If SqlEx.Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(SqlEx.Message), SqlEx)
                     Else
                         Return New MethodResult("Error Deleting 'Sales Invoice Line Batch Quantities' Record: " & SqlEx.Message, SqlEx)

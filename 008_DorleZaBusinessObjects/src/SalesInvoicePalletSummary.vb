@@ -801,7 +801,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                 Catch ex As Exception
                     ' See if it matches the Foreign Key Constraint Violation Number
                     If TypeOf ex Is SqlException Then
-                        If DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                        If DirectCast(ex, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

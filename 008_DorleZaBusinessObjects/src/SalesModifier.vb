@@ -974,7 +974,7 @@ Public Class SalesModifier
                 Catch SqlExceptionError As System.Data.SqlClient.SqlException
                     ' This error code gets the shared foreign-key message, while any other
                     ' SqlException keeps its own text.
-                    If SqlExceptionError.ErrorCode = -2146232060 Then
+                    If SqlExceptionError.Number = 547 Then
                         result = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(SqlExceptionError.Message), SqlExceptionError)
                     Else
                         result = New MethodResult("Error Deleting 'Sales Modifier' Record: " & SqlExceptionError.Message, SqlExceptionError)

@@ -883,7 +883,7 @@ Public Class ScaleRebate : Inherits BaseBusinessClass
                 Catch ex As Exception
                     ' Errors with this code are reported through the foreign-key message
                     ' builder; any other failure reports its raw message.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Scale Rebate' Record: " & ex.Message, ex)

@@ -660,7 +660,7 @@ Public Class ScaleRebateRates
             If TypeOf ex Is SqlClient.SqlException Then
                 ' Errors with this code get the foreign-key message built by CoreApplication. All
                 ' other exceptions fall through to the generic message below.
-                If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

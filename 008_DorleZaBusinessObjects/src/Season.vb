@@ -939,7 +939,7 @@ Public Class Season
                 Catch ex As Exception
                     ' A foreign-key conflict is turned into a message naming the referencing
                     ' data. Any other exception gets the generic message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then   ' In English: "DELETE statement conflicted with COLUMN REFERENCE constraint "EntryForeignKeyName"
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then   ' In English: "DELETE statement conflicted with COLUMN REFERENCE constraint "EntryForeignKeyName"
                         ' Entry being referenced by another table.
                         Dim errorMessage As String = CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message)
                         Return New MethodResult(errorMessage, ex)

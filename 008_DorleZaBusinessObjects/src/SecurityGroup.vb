@@ -1118,7 +1118,7 @@ Public Class SecurityGroup
         Catch ex As Exception
             If TypeOf (ex) Is SqlException Then
                 Dim se As SqlException = DirectCast(ex, System.Data.SqlClient.SqlException)
-                If se.ErrorCode = -2146232060 Then
+                If se.Number = 547 Then
                     Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

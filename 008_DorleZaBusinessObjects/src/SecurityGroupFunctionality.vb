@@ -973,7 +973,7 @@ Public Class SecurityGroupFunctionality
                     ' A SqlException with this error code is given the message from
                     ' CoreApplication.CreateForeignKeyConstraintErrorMessage. Every other
                     ' exception gets the generic delete message.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Security Group Functionality' Record: " & ex.Message, ex)

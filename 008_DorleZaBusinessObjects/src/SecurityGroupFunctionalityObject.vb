@@ -806,7 +806,7 @@ Partial Public Class SecurityGroupFunctionalityObject
         Catch e As Exception
 
             '   Check for Database Constraint error
-            If TypeOf e Is System.Data.SqlClient.SqlException AndAlso CType(e, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf e Is System.Data.SqlClient.SqlException AndAlso CType(e, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(e.Message), e)
             End If
 

@@ -1333,7 +1333,7 @@ Public Class SeedBatch
             Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
         Catch ex As Exception
 
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Seed Batch' Record: " & ex.Message, ex)

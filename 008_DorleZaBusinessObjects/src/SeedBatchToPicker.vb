@@ -926,11 +926,11 @@ Public Class SeedBatchToPicker
 
                     Catch ex As Exception
 
-                        ' Only a SqlException with exactly this ErrorCode gets the foreign-key
+                        ' Only a SqlException with exactly this Number gets the foreign-key
                         ' wording. Every other exception, SQL or not, gets the generic message
                         ' with ex.Message appended.
                         If TypeOf ex Is SqlException AndAlso _
-                        CType(ex, SqlException).ErrorCode = -2146232060 Then
+                        CType(ex, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
 

@@ -827,7 +827,7 @@ Public Class SeedYields
 
 				Catch ex As Exception
 
-					If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+					If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
 						Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					Else
 						Return New MethodResult("Error Deleting 'Seed Yields' Record: " & ex.Message, ex)

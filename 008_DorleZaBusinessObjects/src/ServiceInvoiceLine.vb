@@ -945,7 +945,7 @@ Imports System.Data.SqlClient
           Catch ex As Exception
             ' SqlExceptions with this error code are reported through the foreign-key constraint
             ' message. Every other exception gets the generic deletion message.
-            If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
               Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Service Invoice Line' Record: " & ex.Message, ex)

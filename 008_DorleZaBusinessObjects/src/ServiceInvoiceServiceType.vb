@@ -1007,9 +1007,9 @@ Imports System.Runtime.Serialization
 
         Catch ex As Exception
 
-            ' A SqlException with this ErrorCode becomes the foreign-key message. Any other
+            ' A SqlException with this Number becomes the foreign-key message. Any other
             ' failure keeps its raw message.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
 
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 

@@ -965,7 +965,7 @@ Return New MethodResult(MethodResultStatus.Success)
 Catch sqlEx As SqlClient.SqlException
 ' SQL errors with this code get a message built for foreign-key conflicts; any other
 ' failure is wrapped with the class name.
-If sqlEx.ErrorCode = -2146232060 Then
+If sqlEx.Number = 547 Then
 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(sqlEx.Message), sqlEx)
 Else
 Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & sqlEx.Message, sqlEx)

@@ -708,10 +708,10 @@ Public Class ServiceInvoiceServiceTypePackrunType
         Catch ex As Exception
 
 
-            ' A SqlException with this ErrorCode is reported through
+            ' A SqlException with this Number is reported through
             ' CoreApplication.CreateForeignKeyConstraintErrorMessage; every other exception gets a
             ' generic message ending in ex.Message.
-            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
 
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 

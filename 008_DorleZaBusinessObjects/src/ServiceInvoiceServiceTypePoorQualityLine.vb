@@ -763,7 +763,7 @@ Public Class ServiceInvoiceServiceTypePoorQualityLine
                     End If
                     Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
                 Catch ex As System.Exception
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Service Invoice Service Type Poor Quality Line' Record: " & ex.Message, ex)

@@ -697,7 +697,7 @@ Public Class ServiceInvoiceStatus
         Catch ex As Exception
             ' A SqlException with this error code gets the shared foreign key message. Every
             ' other exception gets a generic message that includes the exception text.
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Service Invoice Status' Record: " & ex.Message, ex)

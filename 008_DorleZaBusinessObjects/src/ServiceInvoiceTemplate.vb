@@ -1004,7 +1004,7 @@ Imports System.Data.Common
         Catch ex As Exception
             ' A matching SqlException is shown with the foreign-key message from CoreApplication.
             ' Any other exception gets the generic delete message with the raw text.
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Service Invoice Template' Record: " & ex.Message, ex)

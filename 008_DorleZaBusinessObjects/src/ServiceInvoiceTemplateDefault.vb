@@ -1019,7 +1019,7 @@ Imports System.Data.SqlClient
                     ' Only this SqlException error code is turned into the foreign key constraint
                     ' message. Every other exception gets the generic message with the driver text
                     ' appended.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else : Return New MethodResult("Error Deleting 'Service Invoice Template Default' Record: " & ex.Message, ex)
                     End If

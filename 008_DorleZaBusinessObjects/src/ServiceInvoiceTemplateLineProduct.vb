@@ -646,7 +646,7 @@ Imports System.ComponentModel
 					' Only a SqlException with this exact error code gets the foreign-key
 					' style message. Any other failure is reported with the raw exception
 					' text.
-					If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+					If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					Else
 						Return New MethodResult("Error Deleting 'Service Invoice Template Line Product' Record: " & ex.Message, ex)

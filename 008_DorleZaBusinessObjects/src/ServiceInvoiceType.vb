@@ -999,11 +999,11 @@ Public Class ServiceInvoiceType
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode gets a foreign-key message built from
+                    ' A SqlException with this Number gets a foreign-key message built from
                     ' the SQL text. Any other exception becomes a generic failure result.
                     If TypeOf ex Is SqlException Then
 
-                        If CType(ex, SqlException).ErrorCode = &H80131904 Then
+                        If CType(ex, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 
                         End If

@@ -783,9 +783,9 @@ Public Class ShiftType
             Return New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
 
         Catch ex As Exception
-            ' A SqlException with this ErrorCode gets its message rewritten as a foreign-key
+            ' A SqlException with this Number gets its message rewritten as a foreign-key
             ' constraint message; every other failure gets the generic text.
-            If (TypeOf ex Is SqlClient.SqlException) AndAlso (CType(ex, SqlClient.SqlException).ErrorCode = -2146232060) Then
+            If (TypeOf ex Is SqlClient.SqlException) AndAlso (CType(ex, SqlClient.SqlException).Number = 547) Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
 

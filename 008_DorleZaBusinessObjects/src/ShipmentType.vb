@@ -778,8 +778,8 @@ Partial Public Class ShipmentType
                     'Check for foreign key constraint error
                     If ex.GetType Is GetType(SqlClient.SqlException) Then
                         Dim oSQLErr As SqlClient.SqlException = CType(ex, SqlClient.SqlException)
-                        'ErrorCode -2146232060 = Foreign Key Constraint error
-                        If oSQLErr.ErrorCode = -2146232060 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
+                        'Number 547 = Foreign Key Constraint error
+                        If oSQLErr.Number = 547 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
 
                     Return New MethodResult("Error Deleting 'Shipment Type' Record: " & ex.Message, ex)

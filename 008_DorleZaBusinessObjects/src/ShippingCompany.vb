@@ -1034,14 +1034,14 @@ Public Class ShippingCompany
                     myMethodResult = New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' Only a SqlException whose ErrorCode equals this constant is reported
+                    ' Only a SqlException whose Number equals this constant is reported
                     ' with the foreign-key constraint message; every other exception is
                     ' wrapped in the general delete error.
                     If TypeOf ex Is SqlException Then
 
-                        Const SqlErrorNumber_CannotDeleteDueToConstraint As Integer = -2146232060
+                        Const SqlErrorNumber_CannotDeleteDueToConstraint As Integer = 547
 
-                        If CType(ex, SqlException).ErrorCode = SqlErrorNumber_CannotDeleteDueToConstraint Then
+                        If CType(ex, SqlException).Number = SqlErrorNumber_CannotDeleteDueToConstraint Then
                             myMethodResult = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                             Return myMethodResult
                         End If

@@ -945,9 +945,9 @@ Public Class SohEdiExportFormat
 
                 Catch ex As Exception
 
-                    ' Only a SqlException with this ErrorCode gets the foreign-key style message;
+                    ' Only a SqlException with this Number gets the foreign-key style message;
                     ' every other failure gets the generic message below.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 
                     Return New MethodResult("Error Deleting 'Soh Edi Export Format' Record: " & ex.Message, ex)
                 End Try

@@ -514,7 +514,7 @@ Public Class StockTakeGroup
 
                 Catch exp As System.Exception
 
-                    If TypeOf (exp) Is SqlClient.SqlException AndAlso CType(exp, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (exp) Is SqlClient.SqlException AndAlso CType(exp, SqlClient.SqlException).Number = 547 Then
                         ' This is "orphaned child" error. Foreign key constaint prevents 
                         ' deletion of a record with child rows.
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(exp.Message), exp)

@@ -792,7 +792,7 @@ Partial Public Class StorageType
         Catch ex As Exception
           ' SQL exceptions with this error code get the application's foreign-key message. Any
           ' other failure gets a generic message with the database text.
-          If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           Else
             Return New MethodResult("Error Deleting 'Storage Type' Record: " & ex.Message, ex)

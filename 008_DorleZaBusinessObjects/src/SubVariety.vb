@@ -809,7 +809,7 @@ Public Class SubVariety
                         Dim sqlex As System.Data.SqlClient.SqlException = CType(ex, System.Data.SqlClient.SqlException)
                         ' SqlExceptions with this error code are reported through the foreign key
                         ' message builder. All other exceptions get the generic message below.
-                        If sqlex.ErrorCode = -2146232060 Then
+                        If sqlex.Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

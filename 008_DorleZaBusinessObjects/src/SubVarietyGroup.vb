@@ -704,7 +704,7 @@ Public Class SubVarietyGroup
             If TypeOf (ex) Is SqlException Then
                 ' Only this error code is turned into a foreign-key message; any other failure
                 ' returns the raw exception message.
-                If CType(ex, SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, SqlException).Number = 547 Then
                     Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

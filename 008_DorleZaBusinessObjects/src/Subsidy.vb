@@ -945,11 +945,11 @@ Imports System.Reflection
                     result = New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is reported through the foreign-key
+                    ' A SqlException with this Number is reported through the foreign-key
                     ' constraint message. Every other exception returns a generic failure that
                     ' includes the exception message.
                     If TryCast(ex, SqlClient.SqlException) IsNot Nothing Then
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -705,11 +705,11 @@ Public Class SubsidyType
       Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
     Catch ex As Exception
-      'SqlException errorcode -2146232060 is attempting to delete a record with related rows in another table which will not allow the 
+      'SqlException errorcode 547 is attempting to delete a record with related rows in another table which will not allow the 
       'foreign key constraint to be violated - the database will prevent it.  By detecting it here the user is given a sensible
       'message rather than the raw sql exception error.
       If TypeOf ex Is SqlException Then
-        If CType(ex, SqlException).ErrorCode = -2146232060 Then
+        If CType(ex, SqlException).Number = 547 Then
           Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
         End If
       End If

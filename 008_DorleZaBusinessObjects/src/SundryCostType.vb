@@ -1308,9 +1308,9 @@ Public Class SundryCostType
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
         Catch ex As Exception
-            ' Only a SqlException with this ErrorCode gets the foreign-key message. Every
+            ' Only a SqlException with this Number gets the foreign-key message. Every
             ' other exception is reported with its own message.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Return New MethodResult("Error Deleting 'Sundry Cost Type' Record: " & ex.Message, ex)
         End Try
 

@@ -810,7 +810,7 @@ Public Class SundryCostTypeGrade
       If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction._DELETED, value)
       Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 		Catch Ex As Exception
-			If TypeOf(Ex) Is SqlException AndAlso CType(Ex, SqlException).ErrorCode = &H80131904 Then
+			If TypeOf(Ex) Is SqlException AndAlso CType(Ex, SqlException).Number = 547 Then
 				Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(Ex.Message), Ex)
 			Else
 				Return New MethodResult("Error Deleting 'Sundry Cost Type Grade' Record: " & Ex.Message, Ex)

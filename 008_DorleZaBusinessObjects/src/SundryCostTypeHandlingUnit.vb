@@ -827,7 +827,7 @@ Public Class SundryCostTypeHandlingUnit
             Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.OK)
 
         Catch ex As Exception
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New Torvovia.Core.MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New Torvovia.Core.MethodResult("Error Deleting 'Sundry Cost Type Handling Unit' Record: " & ex.Message, ex)

@@ -714,11 +714,11 @@ Public Class SundryCostTypeProduce
                     Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
 
-                    ' Only a SqlException with this ErrorCode is turned into the foreign-key
+                    ' Only a SqlException with this Number is turned into the foreign-key
                     ' message. Every other exception gets the generic delete message.
                     If TypeOf (ex) Is SqlClient.SqlException Then
                         Dim sex As SqlClient.SqlException = DirectCast(ex, SqlClient.SqlException)
-                        If sex.ErrorCode = -2146232060 Then
+                        If sex.Number = 547 Then
                             Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

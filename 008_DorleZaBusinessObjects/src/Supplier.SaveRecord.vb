@@ -499,9 +499,9 @@ Partial Public Class Supplier
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
                     Dim sqlErr = TryCast(ex, SqlException)
-                    ' Only a SqlException with this ErrorCode is worded through the foreign-key
+                    ' Only a SqlException with this Number is worded through the foreign-key
                     ' message helper. Any other error returns its own message.
-                    If sqlErr IsNot Nothing AndAlso sqlErr.ErrorCode = -2146232060 Then
+                    If sqlErr IsNot Nothing AndAlso sqlErr.Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Supplier' Record: " & ex.Message, ex)

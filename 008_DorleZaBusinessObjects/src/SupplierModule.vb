@@ -1369,7 +1369,7 @@ Public Class SupplierModule
 
 		Catch ex As Exception
 			If TypeOf ex Is SqlClient.SqlException Then
-				If DirectCast(ex, SqlClient.SqlException).ErrorCode = &H80131904 Then
+				If DirectCast(ex, SqlClient.SqlException).Number = 547 Then
 					Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 				End If
 			End If

@@ -751,9 +751,9 @@ Public Class SupplierModulePickerGroup
 
             Return New MethodResult(MethodResultStatus.Successful)
         Catch ex As Exception
-            ' A SqlException carrying this ErrorCode is reported through the foreign-key message;
+            ' A SqlException carrying this Number is reported through the foreign-key message;
             ' any other exception gets the generic message.
-            If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Supplier Module Picker Group' Record: " & ex.Message, ex)

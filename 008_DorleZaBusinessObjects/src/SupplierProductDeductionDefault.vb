@@ -722,9 +722,9 @@ Public Class SupplierProductDeductionDefault
 						Return New MethodResult(IMethodResult.MethodResultStatus.OK)
 					Catch ex As Exception
 						If TypeOf ex Is System.Data.SqlClient.SqlException Then
-							'	Convert SqlException ErrorCode into something more readable
+							'	Convert SqlException Number into something more readable
 							Dim sqlEx As System.Data.SqlClient.SqlException = CType(ex, System.Data.SqlClient.SqlException)
-							If sqlEx.ErrorCode = -2146232060 Then
+							If sqlEx.Number = 547 Then
 								Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 							End If
 						End If

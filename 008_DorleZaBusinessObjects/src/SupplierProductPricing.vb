@@ -1037,12 +1037,12 @@ Public Class SupplierProductPricing : Inherits BaseBusinessClass
 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' Only SqlExceptions with this ErrorCode get the message from
+                    ' Only SqlExceptions with this Number get the message from
                     ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the
                     ' generic text with the exception attached.
                     Dim sqlEx As SqlClient.SqlException = TryCast(ex, SqlException)
                     If sqlEx IsNot Nothing Then
-                        If sqlEx.ErrorCode = -2146232060 Then
+                        If sqlEx.Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

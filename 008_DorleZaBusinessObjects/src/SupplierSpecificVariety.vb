@@ -809,7 +809,7 @@ Public Class SupplierSpecificVariety
                         If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     Catch e As Exception
-                        If TypeOf e Is SqlException AndAlso CType(e, SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf e Is SqlException AndAlso CType(e, SqlException).Number = 547 Then
                             Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(e.Message), e)
                         End If
                         Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & e.Message, e)

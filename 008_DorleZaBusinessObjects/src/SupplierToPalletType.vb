@@ -815,7 +815,7 @@ Public Class SupplierToPalletType
                 Catch ex As Exception
                     Dim sqlException As SqlClient.SqlException = TryCast(ex, SqlClient.SqlException)
                     If Not sqlException Is Nothing Then
-                        If sqlException.ErrorCode = -2146232060 Then
+                        If sqlException.Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -771,9 +771,9 @@ Public ReadOnly Property CreatedDateTime() As DateTime
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' Only this ErrorCode gets the foreign-key wording. Every other exception is
+                    ' Only this Number gets the foreign-key wording. Every other exception is
                     ' returned with the generic delete message, and none is rethrown.
-                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Supply Plan' Record: " & ex.Message, ex)

@@ -1662,8 +1662,7 @@ Public Class SupplyPlanLine
         Catch e As Exception
 
           If TypeOf e Is System.Data.SqlClient.SqlException Then
-            If DirectCast(e, System.Data.SqlClient.SqlException).ErrorCode =
-               -2146232060 Then
+            If DirectCast(e, System.Data.SqlClient.SqlException).Number = 547 Then
               Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(e.Message), e)
             End If
           End If

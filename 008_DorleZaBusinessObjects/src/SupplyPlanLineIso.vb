@@ -733,11 +733,11 @@ Imports Torvovia.Interfaces
 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' Only an SqlException with this exact ErrorCode is reported through the
+                    ' Only an SqlException with this exact Number is reported through the
                     ' foreign key message; every other failure gets the generic delete
                     ' message.
                     If TypeOf ex Is SqlClient.SqlException Then
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -991,9 +991,9 @@ Public Class TagType
 
                 Catch ex As Exception
 
-                    ' A SqlException carrying this ErrorCode gets the shared foreign-key
+                    ' A SqlException carrying this Number gets the shared foreign-key
                     ' wording. Every other exception gets the generic delete message.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Tag Type' Record: " & ex.Message, ex)

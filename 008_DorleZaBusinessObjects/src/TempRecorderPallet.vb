@@ -737,7 +737,7 @@ Public Class TempRecorderPallet
                 Catch ex As Exception
                     ' SqlExceptions with this error code get a foreign key message built from the
                     ' server text. All other exceptions get a generic message.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Temp Recorder Pallet' Record: " & ex.Message, ex)

@@ -815,7 +815,7 @@ Partial Public Class TemperatureSet
           ' SQL errors with this error code are reported through the foreign key message. Any
           ' other failure gets the generic message with the exception text.
           If TypeOf ex Is SqlClient.SqlException Then
-            If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If CType(ex, SqlClient.SqlException).Number = 547 Then
               Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
           End If

@@ -830,7 +830,7 @@ Inherits BaseBusinessClass
 
           ' Only SqlExceptions carrying this error code get the foreign-key message. Any other
           ' failure is reported with its own message.
-          If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           Else
             Return New MethodResult("Error Deleting 'Temperature Set To Temperature Type' Record: " & ex.Message, ex)

@@ -699,10 +699,10 @@ Public Class TemperatureType
 					result = New MethodResult(IMethodResult.MethodResultStatus.OK)
 
 				Catch ex As Exception
-					' A SqlException with this ErrorCode gets the foreign-key message built by
+					' A SqlException with this Number gets the foreign-key message built by
 					' CoreApplication. Any other exception becomes a generic error that includes
 					' ex.Message.
-					If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+					If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					Else
 						result = New MethodResult("Error Deleting 'Temperature Type' Record: " & ex.Message, ex)

@@ -1033,9 +1033,9 @@ Public Class TemplateGraderSetup
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is reported through the foreign-key
+                    ' A SqlException with this Number is reported through the foreign-key
                     ' constraint message. Other exceptions get the generic delete message.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Template Grader Setup' Record: " & ex.Message, ex)

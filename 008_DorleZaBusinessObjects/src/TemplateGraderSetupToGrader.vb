@@ -746,9 +746,9 @@ Public Class TemplateGraderSetupToGrader
             result = New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
-            ' A SqlException with this ErrorCode is passed to the foreign-key message builder.
+            ' A SqlException with this Number is passed to the foreign-key message builder.
             ' Every other exception gets the generic delete message.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 result = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 result = New MethodResult("Error Deleting 'Template Grader Setup To Grader' Record: " & ex.Message, ex)

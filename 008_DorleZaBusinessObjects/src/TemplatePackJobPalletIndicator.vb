@@ -674,7 +674,7 @@ Public Class TemplatePackJobPalletIndicator
                         ' Only SqlExceptions with this error code are reported with the
                         ' foreign-key message. Every other exception gets the general delete
                         ' message.
-                        If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
                             'this is a foreign key violation from SQL Server
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         Else

@@ -657,11 +657,11 @@ Imports System.Runtime.Serialization
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode gets its message from
+                    ' A SqlException with this Number gets its message from
                     ' CreateForeignKeyConstraintErrorMessage. Every other exception is wrapped
                     ' with the generic delete message.
                     If TypeOf ex Is SqlClient.SqlException AndAlso
-                          DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                          DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Template Pack Job To Printing Station Area' Record: " & ex.Message, ex)

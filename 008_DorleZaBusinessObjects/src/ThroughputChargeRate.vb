@@ -822,10 +822,10 @@ Public Class ThroughputChargeRate
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
-            ' Only a SqlException with this ErrorCode is turned into the foreign-key message.
+            ' Only a SqlException with this Number is turned into the foreign-key message.
             ' Every other exception returns the generic delete error with the exception
             ' attached.
-            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Throughput Charge Rate' Record: " + ex.Message, ex)

@@ -758,9 +758,9 @@ Public Class ThroughputComponent
           Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
         Catch ex As Exception
-          ' SqlExceptions with this ErrorCode are shown with the foreign-key wording. Every
+          ' SqlExceptions with this Number are shown with the foreign-key wording. Every
           ' other failure gets a generic message that includes ex.Message.
-          If TypeOf ex Is SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           Else
             Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

@@ -684,10 +684,10 @@ Public Class ThroughputType
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is reported through the shared foreign
+                    ' A SqlException with this Number is reported through the shared foreign
                     ' key constraint message. Any other failure gets the generic delete message
                     ' with the exception text.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Throughput Type' Record: " & ex.Message, ex)

@@ -1066,10 +1066,10 @@ Partial Public Class ThroughputTypeComponentRate
                     End If
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' A SqlException carrying this ErrorCode is turned into the foreign-key
+                    ' A SqlException carrying this Number is turned into the foreign-key
                     ' message built by CoreApplication. Every other exception gets the generic
                     ' delete message. Both keep the exception.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         result = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         result = New MethodResult("Error Deleting 'Throughput Type Component Rate' Record: " & ex.Message, ex)

@@ -876,10 +876,10 @@ Public Class Trader
       Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
     Catch ex As Exception
-      ' A SqlException with this ErrorCode is reported through the foreign-key constraint
+      ' A SqlException with this Number is reported through the foreign-key constraint
       ' message. Any other failure falls through to the generic message.
       If TypeOf ex Is System.Data.SqlClient.SqlException Then
-        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
           Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
         End If
       End If

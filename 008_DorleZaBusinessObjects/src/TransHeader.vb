@@ -851,9 +851,9 @@ Public Class TransHeader
             Return New MethodResult(MethodResultStatus.Success)
 
         Catch ex As Exception
-            ' A SqlException with this ErrorCode gets the foreign-key wording from
+            ' A SqlException with this Number gets the foreign-key wording from
             ' CoreApplication. Every other exception gets the generic message with ex.Message.
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
 
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else

@@ -249,7 +249,7 @@ Partial Public Class TransPack
                 Catch ex As Exception
                     ' A SqlException with this error code is turned into the application's
                     ' foreign-key message. Every other exception is reported with its raw message.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Trans Pack' Record: " & ex.Message, ex)

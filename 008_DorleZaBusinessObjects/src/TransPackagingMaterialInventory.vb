@@ -1397,10 +1397,10 @@ Public Class TransPackagingMaterialInventory
                     Return New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Pass)
 
                 Catch ex As System.Data.SqlClient.SqlException
-                    ' An SqlException with this ErrorCode is turned into the foreign-key
+                    ' An SqlException with this Number is turned into the foreign-key
                     ' constraint message. Any other SqlException returns the generic deletion text
                     ' with the server message appended.
-                    If ex.ErrorCode = -2146232060 Then
+                    If ex.Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Trans Packaging Material Inventory' Record: " & ex.Message, ex)

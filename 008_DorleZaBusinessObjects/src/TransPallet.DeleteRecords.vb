@@ -213,10 +213,10 @@ Partial Public Class TransPallet
                 Catch ex As Exception
                     Dim sqlEx As SqlException = TryCast(ex, SqlException)
                     If TypeOf ex Is SqlException Then
-                        ' A SqlException with this ErrorCode gets the foreign-key wording. Every
+                        ' A SqlException with this Number gets the foreign-key wording. Every
                         ' other exception gets the generic message below with the original
                         ' exception attached.
-                        If sqlEx.ErrorCode = -2146232060 Then
+                        If sqlEx.Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

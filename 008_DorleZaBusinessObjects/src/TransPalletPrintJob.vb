@@ -899,7 +899,7 @@ Public Class TransPalletPrintJob
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch e As Exception
-                    If TypeOf e Is SqlClient.SqlException AndAlso DirectCast(e, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf e Is SqlClient.SqlException AndAlso DirectCast(e, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(e.Message), e)
                     Else
                         Return New MethodResult("Error Deleting 'Trans Pallet Print Job' Record: " & e.Message, e)

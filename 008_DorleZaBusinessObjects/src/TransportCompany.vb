@@ -1360,10 +1360,10 @@ Public Class TransportCompany
         Catch ex As Exception
             If TypeOf ex Is SqlException Then
                 Dim sqlErr As SqlException = CType(ex, SqlException)
-                ' A SqlException carrying this ErrorCode is reported through the foreign-key
+                ' A SqlException carrying this Number is reported through the foreign-key
                 ' message builder. Any other exception, including other SQL errors, gets the
                 ' generic delete message with the exception attached.
-                If sqlErr.ErrorCode = -2146232060 Then
+                If sqlErr.Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -1206,10 +1206,10 @@ Public Class TruckLoad
                     If TypeOf (ex) Is System.Data.SqlClient.SqlException Then
                         'Check for foreign key constraints.
                         Dim etest As System.Data.SqlClient.SqlException = CType(ex, System.Data.SqlClient.SqlException)
-                        ' Only SqlExceptions with this ErrorCode are reworded through
+                        ' Only SqlExceptions with this Number are reworded through
                         ' CoreApplication.CreateForeignKeyConstraintErrorMessage. Every other
                         ' error returns its raw message after the class prefix.
-                        If etest.ErrorCode = -2146232060 Then
+                        If etest.Number = 547 Then
                             'Convert to a nice error message as it's a common occurrence in app
                             'usage and the client should not see a horrid message.
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)

@@ -906,7 +906,7 @@ Public Class TruckLoadDocumentPrint
                     ' SQL Server errors matching this code are turned into a foreign-key message
                     ' built from the exception text. Any other failure becomes a general delete
                     ' error.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = &H80131904 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Dim msg As String = CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message)
                         Return New MethodResult(msg, ex)
                     Else

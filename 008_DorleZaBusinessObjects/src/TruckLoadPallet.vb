@@ -1123,7 +1123,7 @@ Public Class TruckLoadPallet
                         ' SQL errors with this error code get the foreign-key constraint message.
                         ' Any other failure, SQL or not, falls through to the generic delete
                         ' message below.
-                        If sqlEx.ErrorCode = -2146232060 Then
+                        If sqlEx.Number = 547 Then
                             Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

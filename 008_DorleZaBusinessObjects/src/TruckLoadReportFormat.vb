@@ -808,7 +808,7 @@ Public Class TruckLoadReportFormat
             Return New MethodResult(IMethodResult.MethodResultStatus.success)
 
         Catch ex As Exception
-            If TypeOf (ex) Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf (ex) Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Truck Load Report Format' Record: " & ex.Message, ex)

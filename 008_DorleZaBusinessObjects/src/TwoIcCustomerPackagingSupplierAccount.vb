@@ -968,10 +968,10 @@ Public Class TwoIcCustomerPackagingSupplierAccount
                         Return New MethodResult(IMethodResult.MethodResultStatus.SuccessOK)
 
                     Catch ex As Exception
-                        ' SqlExceptions with this ErrorCode are reported through the
+                        ' SqlExceptions with this Number are reported through the
                         ' foreign-key constraint message; every other failure gets the generic
                         ' delete message.
-                        If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
+                        If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         Return New MethodResult(String.Concat("Error Deleting 'Two Ic Customer Packaging Supplier Account' Record: ", ex.Message), ex)
                     End Try
 

@@ -855,7 +855,7 @@ Public Class TwoIcTransportCompanyPackagingSupplierAccount
 
           ' SqlExceptions with this error code are reported with the foreign key message. All
           ' other failures get the generic message below.
-          If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           End If
 

@@ -719,7 +719,7 @@ Public Class UnitOfMeasure
             Return New MethodResult(IMethodResult.MethodResultStatus.Ok)
         Catch ex As Exception
             'check for foreign key constraint errors
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Unit Of Measure' Record: " & ex.Message, ex)

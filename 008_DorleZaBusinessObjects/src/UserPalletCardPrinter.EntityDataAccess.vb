@@ -768,7 +768,7 @@ Public Class UserPalletCardPrinter
                     ' A SqlException with this error code is turned into the foreign-key
                     ' constraint message. Any other exception gets the generic delete message with
                     ' its text.
-                    If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'User Pallet Card Printer' Record: " & ex.Message, ex)

@@ -907,10 +907,10 @@ Public Class Variety
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
             If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                ' SqlExceptions with this ErrorCode get their message rebuilt by
+                ' SqlExceptions with this Number get their message rebuilt by
                 ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the generic
                 ' prefix below.
-                If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

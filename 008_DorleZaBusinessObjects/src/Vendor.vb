@@ -716,7 +716,7 @@ Public Class Vendor
         Catch ex As Exception
             If (TypeOf (ex) Is SqlClient.SqlException) Then
                 'Check if exception is caused by a forign key constraint violation
-                If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

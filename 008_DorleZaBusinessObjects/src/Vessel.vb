@@ -649,9 +649,9 @@ Public Class Vessel
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
         Catch ex As Exception
-            ' SQL errors with this error code are reported through the foreign key message
+            ' SQL errors with this error number are reported through the foreign key message
             ' helper. Every other exception gets a generic message carrying ex.Message.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = &H80131904 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Vessel' Record: " & ex.Message, ex)

@@ -932,11 +932,11 @@ Public Class VisibleCharacteristic
 
                 Catch ex As Exception
 
-                    'SQL 2008 has given me a new special error code for a foreign key error now '-2146232060'
+                    'SQL 2008 has given me a new special error code for a foreign key error now '547'
                     If TypeOf (ex) Is SqlClient.SqlException Then
                         ' Only this error code is turned into the foreign-key message; every other
                         ' exception gets the generic delete message.
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

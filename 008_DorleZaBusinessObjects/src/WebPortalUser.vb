@@ -787,7 +787,7 @@ Imports Torvovia.Interfaces
             rslt = New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
 
         Catch ex As Exception
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 rslt = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 rslt = New MethodResult("Error Deleting 'Web Portal User' Record: " & ex.Message, ex)

@@ -890,8 +890,8 @@ Public Class WriteOffPack
           End With
 
         Catch ex As Exception
-          'Check for specific constraint exceptions:  e.g. #2146232060 = A Foreign Key Constraint Fails.
-          If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+          'Check for specific constraint exceptions:  e.g. #547 = A Foreign Key Constraint Fails.
+          If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlException).Number = 547 Then
             Return (New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex))
           End If
           Return (New Torvovia.Core.MethodResult("Error Deleting 'Write Off Pack' Record: " & ex.Message, ex))

@@ -887,7 +887,7 @@ Public Class PaymentPoolVariety
                     ' Only a SqlException is checked for the constraint case. Every other
                     ' exception gets the general message below.
                     If TypeOf (ex) Is SqlClient.SqlException Then
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             ' This is a Foreign Key constraint failure
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If

@@ -934,7 +934,7 @@ Public Class PackrunProcessingType : Inherits BaseBusinessClass
                 ' SQL errors with this code get the message built by
                 ' CreateForeignKeyConstraintErrorMessage. All other errors get the generic text
                 ' below.
-                If CType(ex, SqlException).ErrorCode = -2146232060 Then Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
+                If CType(ex, SqlException).Number = 547 Then Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
 
             Return New MethodResult("Error Deleting '" & "Packrun Processing Type" & "' Record: " & ex.Message, ex)

@@ -982,10 +982,10 @@ Partial Public Class AppLog
       Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
     Catch ex As Exception
-      ' A SqlException with this ErrorCode is turned into the foreign-key constraint message; any
+      ' A SqlException with this Number is turned into the foreign-key constraint message; any
       ' other failure gets the generic message.
       If TypeOf ex Is SqlException AndAlso
-       DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+       DirectCast(ex, SqlException).Number = 547 Then
 
         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
       End If

@@ -594,7 +594,7 @@ Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatu
                     Catch ex As Exception
                         ' SqlExceptions with this error code get the foreign-key message built by
                         ' CoreApplication. All other exceptions get the generic message.
-                        If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                         Return New MethodResult("Error Deleting 'App Object Audit Action To Record' Record: " & ex.Message, ex)

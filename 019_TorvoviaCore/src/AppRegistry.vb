@@ -802,10 +802,10 @@ Public Class AppRegistry
             Return New MethodResult(IMethodResult.MethodResultStatus.DeleteOK)
 
         Catch ex As Exception
-            ' SqlExceptions with this error code get a message built for foreign-key
+            ' SqlExceptions with this error number get a message built for foreign-key
             ' conflicts; any other failure reports the raw exception message.
             If TypeOf ex Is System.Data.SqlClient.SqlException _
-                    AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = &H80131904 Then
+                    AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'App Registry' Record: " & ex.Message, ex)

@@ -984,9 +984,9 @@ Partial Public Class AppUser
 
                     Return (New MethodResult(MethodResultStatus.Successful))
                 Catch ex As System.Exception
-                    ' Only a SqlException with this ErrorCode is reported through the
+                    ' Only a SqlException with this Number is reported through the
                     ' foreign-key message. Every other error gets a generic delete message.
-                    If (TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060) Then
+                    If (TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547) Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'App User' Record: " & ex.Message, ex)

@@ -498,7 +498,7 @@ Partial Public Class AppUserConnectionAction
         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
       Catch ex As Exception
-        If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = &H80131904 Then
+        If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
           Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
         Else
           Return New MethodResult("Error Deleting 'App User Connection Action' Record: " & ex.Message, ex)

@@ -719,7 +719,7 @@ Partial Public Class AppUserGroup
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch db As System.Exception
-                    If TypeOf db Is SqlClient.SqlException AndAlso DirectCast(db, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf db Is SqlClient.SqlException AndAlso DirectCast(db, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(db.Message), db)
                     End If
                     Return New MethodResult("Error Deleting 'App User Group' Record: " & db.Message, db)

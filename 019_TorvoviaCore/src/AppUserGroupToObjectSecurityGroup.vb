@@ -784,9 +784,9 @@ Partial Public Class AppUserGroupToObjectSecurityGroup
 					Return (New MethodResult(IMethodResult.MethodResultStatus.OK))
 
 				Catch ex As Exception
-					' SQL errors with this ErrorCode get the foreign-key message. All exceptions
+					' SQL errors with this Number get the foreign-key message. All exceptions
 					' are returned in the result, not thrown.
-					If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+					If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
 						Return (New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex))
 					Else
 						Return (New MethodResult("Error Deleting 'App User Group To Object Security Group' Record: " & ex.Message, ex))

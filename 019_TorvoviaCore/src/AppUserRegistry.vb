@@ -673,7 +673,7 @@ Partial Public Class AppUserRegistry
                 Catch ex As Exception
                     'If an error was trapped the please return as a ForeignKeyConstraintError?
                     If TypeOf ex Is SqlClient.SqlException Then
-                        If DirectCast(ex, SqlClient.SqlException).ErrorCode = &H80131904 Then
+                        If DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                             myMethodResult = New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                             Return myMethodResult
                         End If

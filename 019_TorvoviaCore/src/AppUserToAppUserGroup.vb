@@ -708,7 +708,7 @@ Partial Public Class AppUserToAppUserGroup
             End If
             Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
         Catch ex As System.Data.SqlClient.SqlException
-            If ex.ErrorCode = &H80131904 Then
+            If ex.Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'App User To App User Group' Record: " & ex.Message, ex)

@@ -651,7 +651,7 @@ Imports System.ComponentModel.DataAnnotations
 					Return New MethodResult(IMethodResult.MethodResultStatus.Valid)
 
 				Catch ex As Exception
-					If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+					If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					Else
 						Return New MethodResult("Error Deleting 'App User Type' Record: " & ex.Message, ex)

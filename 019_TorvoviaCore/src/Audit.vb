@@ -775,7 +775,7 @@ Partial Public Class Audit
 			Dim mySqlException As SqlClient.SqlException
 			If TypeOf myException Is SqlClient.SqlException Then
 				mySqlException = CType(myException, SqlClient.SqlException)
-				If mySqlException.ErrorCode = -2146232060 Then
+				If mySqlException.Number = 547 Then
 					Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(myException.Message), myException)
 				End If
 			End If

@@ -538,7 +538,7 @@ Private Const LIST_SQL_ORDER_BY As String = " ORDER BY AuditActionName"
                     Return New MethodResult(IMethodResult.MethodResultStatus.Ok)
                 Catch ex As System.Exception
                     If TypeOf ex Is SqlClient.SqlException Then
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

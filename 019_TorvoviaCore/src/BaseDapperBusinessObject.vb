@@ -694,7 +694,7 @@ Public MustInherit Class BaseDapperBusinessObject(Of TKey, TModel As BaseDapperE
             End If
 
         Catch ex As Global.System.Data.SqlClient.SqlException
-            If ex.ErrorCode = -2146232060 Then
+            If ex.Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
         Catch ex As Exception

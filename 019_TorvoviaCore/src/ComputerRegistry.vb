@@ -638,7 +638,7 @@ Public Class ComputerRegistry
                         Return New MethodResult(IMethodResult.MethodResultStatus.OK)
                     Catch ex As Exception
                         If TypeOf (ex) Is SqlException Then
-                            If DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                            If DirectCast(ex, SqlException).Number = 547 Then
                                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                             End If
                         End If

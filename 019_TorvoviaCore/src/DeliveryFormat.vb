@@ -880,7 +880,7 @@ Partial Public Class DeliveryFormat
                     Return New MethodResult(IMethodResult.MethodResultStatus.DatabaseSuccess)
 
                 Catch ce As Exception
-                    If (TypeOf ce Is SqlException AndAlso CType(ce, SqlException).ErrorCode = -2146232060) Then
+                    If (TypeOf ce Is SqlException AndAlso CType(ce, SqlException).Number = 547) Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ce.Message), ce)
                     End If
                     Return New MethodResult("Error Deleting 'Delivery Format' Record: " & ce.Message, ce)

@@ -722,9 +722,9 @@ Partial Public Class DeliveryMethod
 					Return New MethodResult(MethodResultStatus.MethodResult_Success)
 
 				Catch ex As Exception
-					' A SqlException with this ErrorCode is turned into a foreign-key message.
+					' A SqlException with this Number is turned into a foreign-key message.
 					' Any other failure is reported with its own message.
-					If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+					If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					Else
 						Return New MethodResult("Error Deleting 'Delivery Method' Record: " & ex.Message, ex)

@@ -569,7 +569,7 @@ Public Class DeliveryMethodMode
                         ' A SqlException with this error code is reported through the foreign-key
                         ' constraint message. Every other failure falls through to the generic
                         ' error result returned below.
-                        If TypeOf ex Is SqlClient.SqlException AndAlso (CType(ex, SqlClient.SqlException)).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is SqlClient.SqlException AndAlso (CType(ex, SqlClient.SqlException)).Number = 547 Then
                             oResult = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                             Return oResult
                         End If

@@ -741,7 +741,7 @@ Partial Public Class DeliveryStatus
 			End If
 			mr = New MethodResult(IMethodResult.MethodResultStatus.Successful)
 		Catch ex As Exception
-			If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+			If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
 				Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 			End If
 			Return New MethodResult("Error Deleting 'Delivery Status' Record: " & ex.Message, ex)

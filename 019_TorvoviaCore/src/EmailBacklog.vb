@@ -1037,7 +1037,7 @@ Partial Public Class EmailBacklog
             'Check For Foreign Key 
             If TypeOf (ex) Is SqlException Then
                 Dim sqlEx As SqlException = CType(ex, SqlException)
-                If sqlEx.ErrorCode = -2146232060 Then
+                If sqlEx.Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -680,9 +680,9 @@ Private Const LIST_SQL_ORDER_BY As String = " ORDER BY EmailBacklogId"
             Return New MethodResult(IMethodResult.MethodResultStatus.OK)
         Catch ex As Exception
             If TypeOf ex Is SqlClient.SqlException Then
-                ' Only a SqlException with this ErrorCode gets the foreign-key message. Every
+                ' Only a SqlException with this Number gets the foreign-key message. Every
                 ' other exception gets the generic message below.
-                If (CType(ex, SqlClient.SqlException).ErrorCode = -2146232060) Then
+                If (CType(ex, SqlClient.SqlException).Number = 547) Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

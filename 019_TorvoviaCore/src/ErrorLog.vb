@@ -750,11 +750,11 @@ Partial Public Class ErrorLog
                     Dim ex As Exception
 
                     ex = exDb
-                    ' A SqlException with this ErrorCode is reported through
+                    ' A SqlException with this Number is reported through
                     ' CreateForeignKeyConstraintErrorMessage. Every other failure, including
                     ' other SqlExceptions, gets the generic delete message with the exception
                     ' attached.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Error Log' Record: " + ex.Message, ex)

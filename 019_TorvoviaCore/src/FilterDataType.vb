@@ -695,10 +695,10 @@ Partial Public Class FilterDataType
             Return New MethodResult(IMethodResult.MethodResultStatus.NoError)
 
         Catch ex As System.Exception
-            ' Only a SqlException with this ErrorCode gets its message rewritten by
+            ' Only a SqlException with this Number gets its message rewritten by
             ' CreateForeignKeyConstraintErrorMessage. Every other exception is returned with
             ' its own message.
-            If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Filter Data Type' Record: " & ex.Message, ex)

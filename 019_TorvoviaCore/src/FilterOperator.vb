@@ -806,7 +806,7 @@ Partial Public Class FilterOperator
                 Catch exDb As Exception
                     If TypeOf exDb Is SqlClient.SqlException Then
                         Dim sqlEx As SqlClient.SqlException = CType(exDb, SqlClient.SqlException)
-                        If sqlEx.ErrorCode = -2146232060 Then
+                        If sqlEx.Number = 547 Then
                             ' Foreign key exception details are unreadable, send a cleaner message
                             Return New MethodResult(Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(exDb.Message), exDb)
                         End If

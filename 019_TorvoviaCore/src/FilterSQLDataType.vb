@@ -679,11 +679,11 @@ Partial Public Class FilterSQLDataType
           Return result
         End If
       Catch ex As Exception
-        ' A SqlException with this ErrorCode is reported through the foreign key constraint
+        ' A SqlException with this Number is reported through the foreign key constraint
         ' message. Every other failure gets the generic delete message. Both are returned, not
         ' thrown.
         If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso
-         CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+         CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
           Return New MethodResult(CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
         Else
           Return New MethodResult("Error Deleting 'Filter SQLData Type' Record: " & ex.Message, ex)

@@ -770,9 +770,9 @@ Partial Public Class InstallRequirement
 
 			Dim SqlExc As System.Data.SqlClient.SqlException = TryCast(ex, System.Data.SqlClient.SqlException)
 
-			' Only a SqlException with this ErrorCode gets the foreign key wording. Every other
+			' Only a SqlException with this Number gets the foreign key wording. Every other
 			' failure reports the raw exception message.
-			If (SqlExc IsNot Nothing) AndAlso (SqlExc.ErrorCode = -2146232060) Then
+			If (SqlExc IsNot Nothing) AndAlso (SqlExc.Number = 547) Then
 				Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 			Else
 				Return New MethodResult("Error Deleting 'Install Requirement' Record: " & ex.Message, ex)

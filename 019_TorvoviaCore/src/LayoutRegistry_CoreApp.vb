@@ -515,7 +515,7 @@ Partial Public Class LayoutRegistry
 
       Return New MethodResult(IMethodResult.MethodResultStatus.Success)
     Catch ex As Exception
-      If TypeOf (ex) Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode() = -2146232060 Then
+      If TypeOf (ex) Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
       End If
 

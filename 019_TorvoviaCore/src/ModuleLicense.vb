@@ -637,9 +637,9 @@ Public Class ModuleLicense
           End If
           Return New MethodResult(IMethodResult.MethodResultStatus.eOK)
         Catch ex As Exception
-          ' SQL errors with this ErrorCode get the foreign-key constraint message; all others
+          ' SQL errors with this Number get the foreign-key constraint message; all others
           ' get a generic one.
-          If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           End If
           Return New MethodResult("Error Deleting 'Module License' Record: " & ex.Message, ex)

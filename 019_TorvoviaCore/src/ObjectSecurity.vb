@@ -782,10 +782,10 @@ Partial Public Class ObjectSecurity
 
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is turned into the foreign key
+                    ' A SqlException with this Number is turned into the foreign key
                     ' message; every other exception gets the generic message.
                     If TypeOf (ex) Is SqlException Then
-                        If CType(ex, SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

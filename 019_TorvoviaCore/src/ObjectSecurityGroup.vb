@@ -602,7 +602,7 @@ Partial Public Class ObjectSecurityGroup
             Return New MethodResult(IMethodResult.MethodResultStatus.Ok)
         Catch ex As Exception
             If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                If DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
+                If DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult($"Error Deleting 'Object Security Group' Record: {ex.Message}", ex)
         End Try

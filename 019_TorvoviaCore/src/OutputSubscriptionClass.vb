@@ -1012,7 +1012,7 @@ Partial Public Class OutputSubscription
 
 				Catch ex As Exception
 
-					If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then ' Not specific message.
+					If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then ' Not specific message.
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					End If
 

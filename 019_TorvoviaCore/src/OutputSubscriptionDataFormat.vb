@@ -697,7 +697,7 @@ Partial Public Class OutputSubscriptionDataFormat
 
         Catch ex As Exception
           ' Check if innermost error is foreign key constraint and therfore prevents deletion
-          If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           Else
             Return New MethodResult("Error Deleting 'Output Subscription Data Format' Record: " & ex.Message, ex)

@@ -751,9 +751,9 @@ Partial Public Class PurgeTable
             Return New MethodResult(IMethodResult.MethodResultStatus.Valid)
 
         Catch ex As Exception
-            ' Only a SqlException carrying this ErrorCode is reported through the foreign key
+            ' Only a SqlException carrying this Number is reported through the foreign key
             ' constraint message. Any other exception gets the generic text.
-            If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
 

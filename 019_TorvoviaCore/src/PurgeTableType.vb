@@ -534,10 +534,10 @@ Partial Public Class PurgeTableType
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
                     If TypeOf ex Is SqlClient.SqlException Then
-                        ' A SqlException with this ErrorCode is reported through the
+                        ' A SqlException with this Number is reported through the
                         ' foreign-key constraint message; any other failure gets the generic
                         ' message below.
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -799,7 +799,7 @@ Partial Public Class ReportCriteriaControl
 
       Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
     Catch ex As Exception
-      If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+      If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
       Else
         Return New MethodResult("Error Deleting 'Report Criteria Control' Record: " + ex.Message, ex)

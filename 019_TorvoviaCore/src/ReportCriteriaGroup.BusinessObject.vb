@@ -584,10 +584,10 @@ Partial Public Class ReportCriteriaGroup
                     If broadCastEvents Then Broadcast(EventType, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' Only SqlExceptions with this ErrorCode get the foreign-key constraint
+                    ' Only SqlExceptions with this Number get the foreign-key constraint
                     ' message. Every other failure gets the generic text.
                     If TypeOf (ex) Is SqlException Then
-                        If DirectCast(ex, SqlException).ErrorCode = -2146232060 _
+                        If DirectCast(ex, SqlException).Number = 547 _
                        Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If

@@ -553,9 +553,9 @@ Partial Public Class ScheduleDaysOfMonth
                     If broadCastEvents Then Broadcast(evCode, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.FAIL_OK)
                 Catch ex As Exception
-                    ' An SqlException with this ErrorCode is passed to the foreign-key message
+                    ' An SqlException with this Number is passed to the foreign-key message
                     ' builder for readable text. All other errors get the generic message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Schedule Days Of Month' Record: " & ex.Message, ex)

@@ -520,9 +520,9 @@ Public Partial Class ScheduleLogImportance
           If broadCastEvents Then Me.Broadcast(a, value)
           Return New MethodResult(ResultStatus.Successful)
         Catch ex As Exception
-          ' Only a SqlException with this ErrorCode gets the foreign-key message; every other
+          ' Only a SqlException with this Number gets the foreign-key message; every other
           ' failure gets the generic message.
-          If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           Else
             Return New MethodResult($"Error Deleting 'Schedule Log Importance' Record: {ex.Message}", ex)

@@ -791,10 +791,10 @@ End Function
                     End If
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is turned into the message built by
+                    ' A SqlException with this Number is turned into the message built by
                     ' CoreApplication.CreateForeignKeyConstraintErrorMessage. Every other
                     ' exception gets the generic delete message.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Schedule Months Of Year' Record: " & ex.Message, ex)

@@ -850,7 +850,7 @@ Partial Public Class ScheduleTimeInterval
 					If TypeOf (ex) Is SqlClient.SqlException Then
 						Dim sqlex As SqlClient.SqlException = ex
 						' Delete failed due to foreign key constraint
-						If sqlex.ErrorCode = -2146232060 Then
+						If sqlex.Number = 547 Then
 							Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 						End If
 					End If

@@ -845,7 +845,7 @@ Partial Public Class ScheduleTimeUnit
                         ' CoreApplication.CreateForeignKeyConstraintErrorMessage. Any other
                         ' exception gets the generic delete message. Both return a result rather
                         ' than rethrowing.
-                        If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         Else
                             Return New MethodResult("Error Deleting 'Schedule Time Unit' Record: " & ex.Message, ex)

@@ -555,7 +555,7 @@ Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatu
 				Catch exDB As System.Exception
 					' SqlExceptions with this error code get the foreign-key constraint message;
 					' every other failure gets the generic delete message.
-					If TypeOf exDB Is System.Data.SqlClient.SqlException AndAlso DirectCast(exDB, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+					If TypeOf exDB Is System.Data.SqlClient.SqlException AndAlso DirectCast(exDB, System.Data.SqlClient.SqlException).Number = 547 Then
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(exDB.Message), exDB)
 					Else
 						Return New MethodResult("Error Deleting 'Schedule Weeks Of Month' Record: " & exDB.Message, exDB)

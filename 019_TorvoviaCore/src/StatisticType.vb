@@ -687,9 +687,9 @@ Partial Public Class StatisticType
             If broadCastEvents Then Me.Broadcast(nSoft, value)
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch db As Exception
-            ' Every SqlException carrying this ErrorCode is reported through the foreign-key
+            ' Every SqlException carrying this Number is reported through the foreign-key
             ' message, whatever its number.
-            If TypeOf (db) Is SqlException AndAlso DirectCast(db, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf (db) Is SqlException AndAlso DirectCast(db, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(db.Message), db)
             Else
                 Return New MethodResult("Error Deleting 'Statistic Type' Record: " & db.Message, db)

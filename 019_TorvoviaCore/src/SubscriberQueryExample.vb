@@ -659,9 +659,9 @@ Partial Public Class SubscriberQueryExample
           Return New MethodResult(MethodResultStatus.Successful)
 
         Catch ex As Exception
-          ' Only a SqlException with this ErrorCode goes through the foreign-key message
+          ' Only a SqlException with this Number goes through the foreign-key message
           ' builder. Any other exception gets the generic message.
-          If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           Else
             Return New MethodResult($"Error Deleting 'Subscriber Query Example' Record: {ex.Message}", ex)

@@ -690,7 +690,7 @@ Partial Public Class Subscription
                     Catch ex As Exception
                         ' Trap Foreign Key Contraint Errors and display user friendly message.
                         If TypeOf ex Is SqlClient.SqlException Then
-                            If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                            If CType(ex, SqlClient.SqlException).Number = 547 Then
                                 ' The message is passed through
                                 ' CreateForeignKeyConstraintErrorMessage to give a readable
                                 ' reason; the exception is kept in the result.

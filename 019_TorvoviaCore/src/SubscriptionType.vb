@@ -586,9 +586,9 @@ Partial Public Class SubscriptionType
           End If
           Return New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
         Catch db As System.Exception
-          ' Every SqlException carries the HRESULT 0x80131904. So any SQL error raised during the
-          ' delete takes this branch, not just constraint errors.
-          If TypeOf db Is SqlException AndAlso CType(db, SqlException).ErrorCode = &H80131904 Then
+          ' Only a SqlException with Number 547, a constraint conflict, takes this branch; any
+          ' other error raised during the delete gets the general message.
+          If TypeOf db Is SqlException AndAlso CType(db, SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(db.Message), db)
           Else
             Return New MethodResult("Error Deleting 'Subscription Type' Record: " & db.Message, db)

@@ -705,7 +705,7 @@ Partial Public Class TranslatableControl
                 Catch ex As Exception
                     ' SqlExceptions with this error code get a foreign key constraint message. Any
                     ' other exception is reported as a general delete error.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Translatable Control' Record: " & ex.Message, ex)

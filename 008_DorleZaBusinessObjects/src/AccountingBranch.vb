@@ -876,7 +876,7 @@ Public Class AccountingBranch
                     Dim localMethResult As New MethodResult
                     If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, localMethResult.ErrorMessage) Then
                         If broadCastEvents Then
-                            Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                            Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         End If
 
                         localMethResult.Result = IMethodResult.MethodResultStatus.Successful

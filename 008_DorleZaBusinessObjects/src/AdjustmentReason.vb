@@ -672,7 +672,7 @@ Imports System.ComponentModel.DataAnnotations
                 ' EnforceDelete travels with the request so the provider applies the same rule
                 ' as the local path.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.DELETE, ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                     providerResult.Result = IMethodResult.MethodResultStatus.Complete
                 Else
                     providerResult.Result = IMethodResult.MethodResultStatus.NoDataProviderSet

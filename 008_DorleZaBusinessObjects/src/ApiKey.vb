@@ -598,7 +598,7 @@ Public Class ApiKey
                 Dim _methResult = New Torvovia.Core.MethodResult
                 If MyBase.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, _methResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.iDelete, ID)
+                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.iDelete, value)
                     End If
                     _methResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else

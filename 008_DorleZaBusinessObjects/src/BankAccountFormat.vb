@@ -919,7 +919,7 @@ Public Class BankAccountFormat
 				errmsg = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, errmsg.ErrorMessage) Then
 					REM ' If in the data class all we need is a AcceptChanges if not done in the client side
-					If broadCastEvents Then Broadcast(zalbeRexAction.Delete, ID)
+					If broadCastEvents Then Broadcast(zalbeRexAction.Delete, value)
 					REM	--------------------------------------------
 					errmsg.Result = IMethodResult.MethodResultStatus.Complete
 					REM	--------------------------------------------

@@ -555,7 +555,7 @@ Public Overrides Function DeleteRecord(value As Object, broadCastEvents As Boole
             Dim methodResult2 As New MethodResult()
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult2.ErrorMessage) = True Then
                 If broadCastEvents Then
-                    Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                 End If
                 methodResult2.Result = IMethodResult.MethodResultStatus.Successful
 

@@ -980,7 +980,7 @@ Public Class Batch
                         If broadCastEvents Then
                             'Broadcast action to all interested objects (Including local subscribers
                             'which are not supported when connecting by the service)
-                            Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 
                         End If
 

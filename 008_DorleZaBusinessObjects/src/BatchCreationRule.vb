@@ -811,7 +811,7 @@ Public Class BatchCreationRule
                 Dim datResult As New MethodResult
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, datResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     datResult.Result = IMethodResult.MethodResultStatus.Success
 
                 Else

@@ -1022,7 +1022,7 @@ Public Class BatchMarket
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mmr.ErrorMessage) = True Then
                     If broadCastEvents Then
                         '-- Tell all other clients that this object has been changed/added so they can refresh (if applicable)
-                        Broadcast(IObjectEvents.zalbeRexAction.rObjectDeleted, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.rObjectDeleted, value)
                     End If
                     mmr.Result = IMethodResult.MethodResultStatus.Successful
                 Else

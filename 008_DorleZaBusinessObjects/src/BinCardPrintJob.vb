@@ -956,7 +956,7 @@ Public Class BinCardPrintJob
             Case ISystemArguments.ClientTypeIndex.Mobile, ISystemArguments.ClientTypeIndex.WebApi
                 Dim mResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     mResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     mResult.Result = IMethodResult.MethodResultStatus.Exception

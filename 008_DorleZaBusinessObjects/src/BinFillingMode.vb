@@ -816,7 +816,7 @@ Public Property BinFillingModeDescription() As String
                 With objmethodresult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, .ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                         End If
                         .Result = IMethodResult.MethodResultStatus.Success
                     Else

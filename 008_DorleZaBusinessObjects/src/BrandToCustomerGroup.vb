@@ -698,7 +698,7 @@ Public Class BrandToCustomerGroup
                 Dim resultWCF As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, resultWCF.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     resultWCF.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -693,7 +693,7 @@ Public Class CharacteristicType
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
                         ' Broadcast the Deleted event
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -605,7 +605,7 @@ Imports System.ComponentModel.DataAnnotations
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.rsDelete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.rsDelete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else

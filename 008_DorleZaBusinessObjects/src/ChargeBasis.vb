@@ -927,7 +927,7 @@ Partial Public Class ChargeBasis
             Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Mobile
                 Dim result As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     result.Result = IMethodResult.MethodResultStatus.OK
                 Else
                     result.Result = IMethodResult.MethodResultStatus.DataProviderValidationError

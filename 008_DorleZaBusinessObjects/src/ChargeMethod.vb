@@ -982,7 +982,7 @@ Public Class ChargeMethod
                     ' itself. DeleteRecordOK and DeleteChildren below are not run for these
                     ' clients.
                     If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, res.ErrorMessage) Then
-                        If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.objectDeleted, Me.ID)
+                        If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.objectDeleted, value)
                         res.Result = IMethodResult.MethodResultStatus.Success
                     Else
                         res.Result = IMethodResult.MethodResultStatus.ServerError

@@ -702,7 +702,7 @@ Public Class ChargeMethodToCharacteristicParent
                 rResult = New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, rResult.ErrorMessage) = True Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     rResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK
                 Else

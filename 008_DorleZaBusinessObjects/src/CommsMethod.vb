@@ -714,7 +714,7 @@ Public Class CommsMethod
         ' The remote provider receives EnforceDelete, so a flag set on this instance carries over.
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, wcfResult.ErrorMessage) Then
           If broadCastEvents Then
-            Broadcast(IObjectEvents.zalbeRexAction.Removed, Me.ID)
+            Broadcast(IObjectEvents.zalbeRexAction.Removed, value)
           End If
           wcfResult.Result = IMethodResult.MethodResultStatus.Successful
         Else

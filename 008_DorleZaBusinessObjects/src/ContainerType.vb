@@ -714,7 +714,7 @@ Public Class ContainerType
             Case ISystemArguments.ClientTypeIndex.Wcf, ISystemArguments.ClientTypeIndex.RestApi
                 deleteResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, deleteResult.ErrorMessage) = True Then
-                    If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.ObjectDelete, Me.ID) ' Send update message to all users on laptops and desktops.
+                    If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.ObjectDelete, value) ' Send update message to all users on laptops and desktops.
                     deleteResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     deleteResult.Result = IMethodResult.MethodResultStatus.FailureNoMessage

@@ -972,7 +972,7 @@ Public Class ContractPackingInvoice
         ' Browser and thin clients delete through the provider. Events are broadcast only when
         ' it succeeds.
         If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.xDelete, Me.ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.xDelete, value)
           methodResult.Result = IMethodResult.MethodResultStatus.Success
         Else
           methodResult.Result = IMethodResult.MethodResultStatus.RollBack

@@ -826,7 +826,7 @@ Public Class ContractPackingInvoiceLine : Inherits BaseBusinessClass
             Case ISystemArguments.ClientTypeIndex.Local, ISystemArguments.ClientTypeIndex.Webservice
                 myMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myMethodResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     myMethodResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     myMethodResult.Result = IMethodResult.MethodResultStatus.Failed

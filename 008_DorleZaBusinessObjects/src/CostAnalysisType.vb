@@ -647,7 +647,7 @@ Public Class CostAnalysisType
             Case ISystemArguments.ClientTypeIndex.WebService, ISystemArguments.ClientTypeIndex.CachedWebService
                 Dim result As New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     result.Result = IMethodResult.MethodResultStatus.CommunicationError

@@ -1080,7 +1080,7 @@ Public Class CostType
                 Dim outcome As New MethodResult
                 Dim ok As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, outcome.ErrorMessage)
                 If ok Then
-                    If broadCastEvents Then Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.delete, ID)
+                    If broadCastEvents Then Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.delete, value)
                     outcome.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
                     outcome.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.ServiceFailure

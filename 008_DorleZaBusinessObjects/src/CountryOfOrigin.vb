@@ -746,7 +746,7 @@ Public Class CountryOfOrigin : Inherits BaseBusinessClass
                                                              Me.EnforceDelete,
                                                              .ErrorMessage) Then
                         If broadCastEvents Then
-                            Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                            Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         End If
                         .Result = IMethodResult.MethodResultStatus.Success
                     Else

@@ -718,7 +718,7 @@ Public Class CreditHandlingUnitSummary
         Dim myResult = New MethodResult()
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myResult.ErrorMessage) Then
 
-          If broadCastEvents Then Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.delete, Me.ID)
+          If broadCastEvents Then Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.delete, value)
           myResult.Result = IMethodResult.MethodResultStatus.Successful
 
         Else

@@ -814,7 +814,7 @@ Partial Public Class CreditLimit
         Dim methodResultDelete As New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResultDelete.ErrorMessage) = True Then
           If broadCastEvents Then
-            Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+            Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           End If
           methodResultDelete.Result = IMethodResult.MethodResultStatus.Successful
         Else

@@ -726,7 +726,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             Case ISystemArguments.ClientTypeIndex.DataExchange, ISystemArguments.ClientTypeIndex.FreshPlatformApi
                 Dim mr As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mr.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.Id)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     mr.Result = IMethodResult.MethodResultStatus.success
                 Else
                     mr.Result = IMethodResult.MethodResultStatus.DatabaseFailure

@@ -895,7 +895,7 @@ Public Class CreditNoteOperationalCost
             Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.ServiceClient, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.None
                 Dim mrd As New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mrd.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     mrd.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
                     mrd.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.ApplicationError

@@ -800,7 +800,7 @@ Public Class CreditPack
                 Dim response As New MethodResult()
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, response.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     response.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     response.Result = IMethodResult.MethodResultStatus.InternalError

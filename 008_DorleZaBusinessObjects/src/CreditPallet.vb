@@ -1077,7 +1077,7 @@ Implements DorleZa.Interfaces.IBulkTransactionClass
                 Dim ora As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, ora.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.DELETED, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.DELETED, value)
                     End If
                     ora.Result = IMethodResult.MethodResultStatus.SUCCESS
                 Else

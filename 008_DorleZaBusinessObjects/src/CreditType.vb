@@ -789,7 +789,7 @@ Partial Public Class CreditType
                 ' The provider receives EnforceDelete as well as ignoreWarnings. Broadcast
                 ' sends ID, not value.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, oRetProvider.ErrorMessage) Then
-                    If broadCastEvents Then [Broadcast](IObjectEvents.zalbeRexAction.Deleted, ID)
+                    If broadCastEvents Then [Broadcast](IObjectEvents.zalbeRexAction.Deleted, value)
                     oRetProvider.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     oRetProvider.Result = IMethodResult.MethodResultStatus.DataProviderError

@@ -812,7 +812,7 @@ Imports System.Reflection
                 Dim localResult As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, localResult.ErrorMessage) Then
 
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     localResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     localResult.Result = IMethodResult.MethodResultStatus.ProviderFailure

@@ -1202,7 +1202,7 @@ Public Class CustomFileFormat
                 Dim myResult As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleting, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleting, value)
                     End If
                     myResult.Result = IMethodResult.MethodResultStatus.Success
                 Else

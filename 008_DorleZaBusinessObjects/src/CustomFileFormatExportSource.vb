@@ -706,7 +706,7 @@ Public Class CustomFileFormatExportSource
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rslt.ErrorMessage) Then
 
 					If broadCastEvents Then
-						Broadcast(IObjectEvents.zalbeRexAction.saDeleted, ID)
+						Broadcast(IObjectEvents.zalbeRexAction.saDeleted, value)
 					End If
 					rslt.Result = IMethodResult.MethodResultStatus.cvSuccess
 

@@ -655,7 +655,7 @@ Public Class CustomFileFormatInvoiceType : Inherits BaseBusinessClass
 
                 Dim rslt As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rslt.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(zalbeRexAction.Delete, value)
                     rslt.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     rslt.Result = IMethodResult.MethodResultStatus.Error

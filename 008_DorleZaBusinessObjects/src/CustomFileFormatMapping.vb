@@ -1358,7 +1358,7 @@ Public Class [CustomFileFormatMapping]
 				methodResult = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
 					If broadCastEvents Then
-						Broadcast(IObjectEvents.zalbeRexAction.DELETE, Me.ID)
+						Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
 					End If
 					methodResult.Result = IMethodResult.MethodResultStatus.Success
 				Else

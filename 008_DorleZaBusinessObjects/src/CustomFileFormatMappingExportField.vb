@@ -1094,7 +1094,7 @@ Public Class CustomFileFormatMappingExportField
                 With methodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, .ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         End If
                         .Result = IMethodResult.MethodResultStatus.Success
                     Else

@@ -541,7 +541,7 @@ Public Class CustomFileFormatMappingFormatType
                 Dim methodResult As New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, methodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                        Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK
                 Else

@@ -588,7 +588,7 @@ Public Class CustomFileFormatMappingGroupType
                 ' permanent delete is chosen the same way on both paths.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, errr.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     errr.Result = IMethodResult.MethodResultStatus.Success
                 Else

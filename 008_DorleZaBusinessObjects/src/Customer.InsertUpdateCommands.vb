@@ -328,7 +328,7 @@ Partial Public Class Customer
             Dim oResult As IMethodResult = New MethodResult()
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, oResult.ErrorMessage) Then
                 If broadCastEvents Then
-                    Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.eDelete, ID)
+                    Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.eDelete, value)
                 End If
                 oResult.Result = IMethodResult.MethodResultStatus.Successful
             Else

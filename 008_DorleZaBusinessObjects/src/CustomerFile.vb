@@ -823,7 +823,7 @@ Public Class CustomerFile
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings,
                                                          Me.EnforceDelete, objMethodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     objMethodResult.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -1280,7 +1280,7 @@ Public Class CustomerGroup
                 Dim resultObj As IMethodResult = New MethodResult()
                 If (mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, resultObj.ErrorMessage)) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                     End If
                     resultObj.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -651,7 +651,7 @@ Public Class CustomerGroupDateConfiguration
 			Case ISystemArguments.ClientTypeIndex.Desktop, ISystemArguments.ClientTypeIndex.Server
             Dim result As IMethodResult = New MethodResult
             If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
-               If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+               If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                result.Result = IMethodResult.MethodResultStatus.Success
             Else
                result.Result = IMethodResult.MethodResultStatus.DataProviderError

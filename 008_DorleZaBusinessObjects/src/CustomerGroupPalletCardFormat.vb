@@ -873,7 +873,7 @@ Public Class CustomerGroupPalletCardFormat
                 Dim rslt As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, firstMR.ErrorMessage)
                 If rslt Then
                     If broadCastEvents Then
-                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     firstMR.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else

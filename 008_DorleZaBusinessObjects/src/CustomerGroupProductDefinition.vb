@@ -887,7 +887,7 @@ Public Class CustomerGroupProductDefinition
         'saving will be handled by data provider
         Dim methodResult As New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, methodResult.ErrorMessage) Then
-          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.atDelete, Me.ID)
+          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.atDelete, value)
           methodResult.Result = MethodResultStatus.OK
         Else
           methodResult.Result = MethodResultStatus.Failed

@@ -702,7 +702,7 @@ Public Class CustomerMobileProduct
                 Dim r1 As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, r1.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, [ID])
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     r1.Result = MethodResultStatus.Success
                 Else

@@ -1267,7 +1267,7 @@ Public Class CustomerMobileProductAttribute
         Dim methodResult As Torvovia.Interfaces.IMethodResult = New Torvovia.Core.MethodResult()
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
 
-          If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, ID) 'Should this be before the success (somehow)?
+          If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value) 'Should this be before the success (somehow)?
           methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK
         Else
           methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Error

@@ -866,7 +866,7 @@ Public Class CustomerPackagingMaterialSummary
             Case ISystemArguments.ClientTypeIndex.AppServerSide, ISystemArguments.ClientTypeIndex.WebServerSide
                 result = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     result.Result = IMethodResult.MethodResultStatus.Failure

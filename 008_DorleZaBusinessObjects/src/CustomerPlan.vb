@@ -818,7 +818,7 @@ Public Class CustomerPlan
                 Dim res As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, res.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     res.Result = IMethodResult.MethodResultStatus.Success
                 Else

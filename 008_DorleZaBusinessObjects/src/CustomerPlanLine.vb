@@ -1324,7 +1324,7 @@ Public Class CustomerPlanLine
                 ' the outcome alone. Only the broadcast happens locally.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete,
                         remoteResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     remoteResult.Result = IMethodResult.MethodResultStatus.OK
                 Else
                     remoteResult.Result = IMethodResult.MethodResultStatus.DatabaseError

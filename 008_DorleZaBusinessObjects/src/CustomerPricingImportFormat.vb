@@ -763,7 +763,7 @@ Public Class CustomerPricingImportFormat
                 result = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.ObjectDelete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.ObjectDelete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -755,7 +755,7 @@ Public Class CustomerProductPricing
             Case ClientTypeIndex.Web, ClientTypeIndex.API
                 Dim MethodResult As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, MethodResult.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
 
                     MethodResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else

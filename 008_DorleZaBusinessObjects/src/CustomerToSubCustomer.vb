@@ -802,7 +802,7 @@ Public Class CustomerToSubCustomer
             result = New MethodResult
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                 If broadCastEvents Then
-                    Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                    Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                 End If
                 result.Result = IMethodResult.MethodResultStatus.Successful
             Else

@@ -647,7 +647,7 @@ Public Class DateType
                 Dim result1 As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result1.ErrorMessage) = True Then
                     If broadCastEvents = True Then
-                        Broadcast(IObjectEvents.zalbeRexAction.DeleteAction, ID())
+                        Broadcast(IObjectEvents.zalbeRexAction.DeleteAction, value)
                     End If
                     result1.Result = IMethodResult.MethodResultStatus.Successful
                 Else

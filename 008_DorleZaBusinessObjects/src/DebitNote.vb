@@ -987,7 +987,7 @@ Partial Public Class DebitNote
 
                     If broadCastEvents Then
                         'Notify the rest of the world of the changes
-                        Broadcast(IObjectEvents.zalbeRexAction.rDeleted, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.rDeleted, value)
                     End If
 
                     methodResult.Result = IMethodResult.MethodResultStatus.Success

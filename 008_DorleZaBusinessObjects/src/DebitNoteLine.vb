@@ -766,7 +766,7 @@ Public Class DebitNoteLine
                 Dim methodResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     methodResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else

@@ -1072,7 +1072,7 @@ Public Class DebitNoteOperationalCost
             Case ISystemArguments.ClientTypeIndex.WinClientConnectedToWebServiceDirect, ISystemArguments.ClientTypeIndex.WinClientConnectedToWebServiceViaProxy
                 Dim deleteResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(DirectCast(Me, IDataObject), value, ignoreWarnings, EnforceDelete, deleteResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     deleteResult.Result() = IMethodResult.MethodResultStatus.Success
                 Else
                     deleteResult.Result = IMethodResult.MethodResultStatus.SystemError

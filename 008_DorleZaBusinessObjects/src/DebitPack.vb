@@ -812,7 +812,7 @@ Public Class DebitPack
             Case ISystemArguments.ClientTypeIndex.WebBrowser, ISystemArguments.ClientTypeIndex.WebServer
                 Dim mr As New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mr.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     mr.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     mr.Result = IMethodResult.MethodResultStatus.BusinessFailure

@@ -763,7 +763,7 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
       Case ISystemArguments.ClientTypeIndex.RemoteWcfClient, ISystemArguments.ClientTypeIndex.Server
         Dim myResult As New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myResult.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete, ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete, value)
           myResult.Result = IMethodResult.MethodResultStatus.Success
         Else
           myResult.Result = IMethodResult.MethodResultStatus.SaveRecordError

@@ -682,7 +682,7 @@ Public Class DebitType
             Case ISystemArguments.ClientTypeIndex.WinForm, ISystemArguments.ClientTypeIndex.WebForm
                 Dim myResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID) 'Broadcast Event
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value) 'Broadcast Event
                     myResult.Result = MethodResultStatus.Successful
                 Else
                     myResult.Result = MethodResultStatus.Fail

@@ -739,7 +739,7 @@ Public Class Debtor
                 Dim providerResult As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(zalbeRexAction.ClientTableDelete, ID)
+                        Broadcast(zalbeRexAction.ClientTableDelete, value)
                     End If
                     providerResult.Result = IMethodResult.MethodResultStatus.OK
                 Else

@@ -817,7 +817,7 @@ Public Class DeductionType
                 ' EnforceDelete is passed through, so the provider gets the same choice between
                 ' soft and forced delete as the local path.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     result.Result = IMethodResult.MethodResultStatus.ErrorOccurred

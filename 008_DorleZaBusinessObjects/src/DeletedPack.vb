@@ -683,7 +683,7 @@ Public Class DeletedPack
                 Dim result1 As IMethodResult = New MethodResult
                 With result1
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
-                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                         .Result = IMethodResult.MethodResultStatus.Ok
                     Else
                         .Result = IMethodResult.MethodResultStatus.Failed

@@ -867,7 +867,7 @@ Public Class DespatchAllocatePack
     Dim opResult = New MethodResult
     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, opResult.ErrorMessage) Then
      'All good
-     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
      opResult.Result = IMethodResult.MethodResultStatus.Successful
     Else
      opResult.Result = IMethodResult.MethodResultStatus.Unsuccessful

@@ -674,7 +674,7 @@ Required(ErrorMessage:="Pallet is required"), _
             Case ISystemArguments.ClientTypeIndex.APPSERVER, ISystemArguments.ClientTypeIndex.CASSINI
                 Dim myRemoteResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, MyBase.EnforceDelete, myRemoteResult.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     myRemoteResult.Result = IMethodResult.MethodResultStatus.OK
                 Else
                     myRemoteResult.Result = IMethodResult.MethodResultStatus.RemoteFailed

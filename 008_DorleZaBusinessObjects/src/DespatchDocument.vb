@@ -791,7 +791,7 @@ Public Class [DespatchDocument]
     If bSuccess Then
      ' Broadcast event
      If broadCastEvents Then
-      Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+      Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
      End If
      Result.Result = IMethodResult.MethodResultStatus.Succeeded
     Else

@@ -1071,7 +1071,7 @@ Public Class DespatchHandlingUnitSummary
             Case ISystemArguments.ClientTypeIndex.ClientDataService, ISystemArguments.ClientTypeIndex.ClientServerConsole
                 Dim providerResult As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, providerResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                     providerResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     providerResult.Result = IMethodResult.MethodResultStatus.GeneralErrorPreventedCompletion

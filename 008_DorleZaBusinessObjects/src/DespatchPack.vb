@@ -990,7 +990,7 @@ Imports System.ComponentModel
                     oRet = New MethodResult
                     With oRet
                         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
-                            If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                            If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                             .Result = IMethodResult.MethodResultStatus.Successful
                         Else
                             .Result = IMethodResult.MethodResultStatus.ValidTodate

@@ -666,7 +666,7 @@ Public Class DespatchPackagingMaterialSummary
 
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, resDelete.ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.DeleteObject, ID)
+                            Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.DeleteObject, value)
                         End If
                         resDelete.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                     Else

@@ -552,7 +552,7 @@ Public Class DespatchPallet
                 Dim mResult As New Torvovia.Core.MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Remove, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Remove, value)
                     End If
                     mResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Result
                 Else

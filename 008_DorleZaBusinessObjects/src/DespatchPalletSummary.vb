@@ -988,7 +988,7 @@ Public Class DespatchPalletSummary
                 Dim serverResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, serverResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                     End If
                     serverResult.Result = IMethodResult.MethodResultStatus.OK
                 Else

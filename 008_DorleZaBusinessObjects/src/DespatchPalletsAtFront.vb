@@ -824,7 +824,7 @@ End Function
               Dim deleteResult As New Torvovia.Core.MethodResult
               If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, Me.EnforceDelete, deleteResult.ErrorMessage) Then
                   If broadCastEvents Then
-                      Me.Broadcast(IObjectEvents.zalbeRexAction.eDelete, Me.ID)
+                      Me.Broadcast(IObjectEvents.zalbeRexAction.eDelete, value)
                   End If
                   deleteResult.Result = IMethodResult.MethodResultStatus.OK
               Else

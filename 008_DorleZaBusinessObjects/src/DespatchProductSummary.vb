@@ -1009,7 +1009,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                 mr = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     mr.Result = IMethodResult.MethodResultStatus.OK
                 Else

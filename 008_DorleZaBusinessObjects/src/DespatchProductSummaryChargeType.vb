@@ -775,7 +775,7 @@ Public Overrides Overloads Function DeleteRecord(value As Object, broadCastEvent
 
       Dim MR As New MethodResult
       If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, MR.ErrorMessage) Then
-        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
         MR.Result = IMethodResult.MethodResultStatus.Successful
       Else
         MR.Result = IMethodResult.MethodResultStatus.Failed

@@ -853,7 +853,7 @@ Imports System.Linq.Expressions
                 mthR = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mthR.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     mthR.Result = IMethodResult.MethodResultStatus.Successful
                 Else

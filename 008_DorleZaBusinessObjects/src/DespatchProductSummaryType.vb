@@ -641,7 +641,7 @@ Public Class DespatchProductSummaryType
             Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WinForm, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WebForm
                 Dim myResult As New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.VE_DELETE, Me.ID)
+                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.VE_DELETE, value)
                     myResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK
                 Else
                     myResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.DataProviderError

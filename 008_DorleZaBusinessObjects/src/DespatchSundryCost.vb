@@ -1121,7 +1121,7 @@ Public Class DespatchSundryCost
                 Dim oResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, oResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                     End If
                     oResult.Result = IMethodResult.MethodResultStatus.Success
                 Else

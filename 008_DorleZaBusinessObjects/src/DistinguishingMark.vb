@@ -682,7 +682,7 @@ Public Class DistinguishingMark
             Case ISystemArguments.ClientTypeIndex.AppServer, ISystemArguments.ClientTypeIndex.Scheduler
                 methodResult = New MethodResult
                 If (mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, methodResult.ErrorMessage)) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     methodResult.Result = IMethodResult.MethodResultStatus.Succeeded
                 Else
                     methodResult.Result = IMethodResult.MethodResultStatus.Failed

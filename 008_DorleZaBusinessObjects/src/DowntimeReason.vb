@@ -770,7 +770,7 @@ Public Class DowntimeReason
                 Dim methResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete_, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete_, value)
                     End If
                     methResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else

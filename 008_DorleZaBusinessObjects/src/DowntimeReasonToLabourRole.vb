@@ -649,7 +649,7 @@ Public Class DowntimeReasonToLabourRole
                 Dim localResult As New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, localResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     End If
                     localResult.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -787,7 +787,7 @@ Public Class Driver
                 mthdResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mthdResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.rDelete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.rDelete, value)
                     End If
                     mthdResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else

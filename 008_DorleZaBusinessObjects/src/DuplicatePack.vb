@@ -955,7 +955,7 @@ RadListFilter(True, 0)>
                 Dim remoteResult As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, remoteResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     End If
                     remoteResult.Result = IMethodResult.MethodResultStatus.OK
                 Else

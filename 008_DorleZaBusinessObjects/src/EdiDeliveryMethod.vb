@@ -936,7 +936,7 @@ Public Class EdiDeliveryMethod
 
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, providerResult.ErrorMessage) Then
 					If broadCastEvents Then
-						Me.Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+						Me.Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
 					End If
 
 					providerResult.Result = MethodResultStatus.Success

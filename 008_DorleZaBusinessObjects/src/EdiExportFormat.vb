@@ -810,7 +810,7 @@ Public Class EdiExportFormat
 					'------------------------------------------
 					'Notify other local and remote subscribers
 					'------------------------------------------
-					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.eRecordDelete, ID)
+					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.eRecordDelete, value)
 
 					ClientMethodResult.Result = IMethodResult.MethodResultStatus.Pass
 				Else

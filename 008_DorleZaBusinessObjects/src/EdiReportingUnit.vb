@@ -653,7 +653,7 @@ Public Class EdiReportingUnit
             Case ISystemArguments.ClientTypeIndex.Service, ISystemArguments.ClientTypeIndex.WebService
                 Dim deleteMethodResult As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, deleteMethodResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DEL, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DEL, value)
 
                     deleteMethodResult.Result = IMethodResult.MethodResultStatus.Success
                 Else

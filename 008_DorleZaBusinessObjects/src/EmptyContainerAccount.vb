@@ -744,7 +744,7 @@ Public Class EmptyContainerAccount
             Case ISystemArguments.ClientTypeIndex.RadWebClient, ISystemArguments.ClientTypeIndex.RadServerClient
                 Dim oResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, oResult.ErrorMessage) Then
-                    If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     oResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     oResult.Result = IMethodResult.MethodResultStatus.Failed

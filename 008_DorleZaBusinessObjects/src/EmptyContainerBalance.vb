@@ -885,7 +885,7 @@ Public Class EmptyContainerBalance
                 result = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.DeleteRec, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.DeleteRec, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else

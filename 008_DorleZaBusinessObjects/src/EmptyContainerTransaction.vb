@@ -1066,7 +1066,7 @@ Public Class EmptyContainerTransaction
 			Case ISystemArguments.ClientTypeIndex.WCF_Client, ISystemArguments.ClientTypeIndex.WCF_Server
 				results = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, results.ErrorMessage) Then
-					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.reDelete, Me.ID)
+					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.reDelete, value)
 					results.Result = MethodResultStatus.Successful
 					Return results
 				End If

@@ -991,7 +991,7 @@ Public Class EmptyContainerType
                 Dim rr As IMethodResult = New MethodResult()
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rr.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
 
                     rr.Result = IMethodResult.MethodResultStatus.Successful
                 Else

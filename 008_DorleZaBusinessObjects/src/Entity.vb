@@ -1131,7 +1131,7 @@ Public Class Entity
                 Dim mr As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.DeletedRecord, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.DeletedRecord, value)
                     End If
                     mr.Result = IMethodResult.MethodResultStatus.Successful
                 Else

@@ -1425,7 +1425,7 @@ Public Class EntityAddress
                     Dim MethodResult As New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, MethodResult.ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                         End If
                         MethodResult.Result = IMethodResult.MethodResultStatus.Success
                     Else

@@ -780,7 +780,7 @@ Public Class EntityAddressExchangeMaterial
                 With providerResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) = True Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.etDelete, ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.etDelete, value)
                         End If
                         .Result = IMethodResult.MethodResultStatus.Success
                     Else

@@ -637,7 +637,7 @@ Public Class EntityAddressType : Inherits BaseBusinessClass : Implements IFileIm
         If mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.ServerSide Or mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.SecureClient Then
             Dim MethodResult1 As IMethodResult = New MethodResult
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, MethodResult1.ErrorMessage) Then
-                If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                 MethodResult1.Result = MethodResultStatus.Success
             Else
                 MethodResult1.Result = MethodResultStatus.ValidationError

@@ -1106,7 +1106,7 @@ Public Class EntityBankAccount
         Case ISystemArguments.ClientTypeIndex.WcfService, ISystemArguments.ClientTypeIndex.WebApi
           result = New MethodResult
           If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-            If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+            If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
             result.Result = IMethodResult.MethodResultStatus.Success
           Else
             result.Result = IMethodResult.MethodResultStatus.ProviderError

@@ -835,7 +835,7 @@ Public Class EntityCommunicationType
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings,
                                                          EnforceDelete, method.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     method.Result = IMethodResult.MethodResultStatus.Successful
                 Else

@@ -958,7 +958,7 @@ Public Class EntityDocumentEmailAddress : Inherits Torvovia.Core.BaseBusinessCla
                    Dim prevResult As IMethodResult = New Torvovia.Core.MethodResult
                    If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, prevResult.ErrorMessage) Then
                        ' ** Raise a Torvovia Data Object Event for the Records changes. ** '
-                       If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Removed, ID)
+                       If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Removed, value)
 
                        prevResult.Result = IMethodResult.MethodResultStatus.Successful
                    Else

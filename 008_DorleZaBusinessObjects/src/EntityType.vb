@@ -624,7 +624,7 @@ Partial Public Class EntityType
                 With remoteMethod
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, .ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.DELETED, Me.ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.DELETED, value)
                         End If
                         .Result = IMethodResult.MethodResultStatus.SUCCESS
                     Else

@@ -564,7 +564,7 @@ Public Class ExternalPackScan
             Case ISystemArguments.ClientTypeIndex.WCF, ISystemArguments.ClientTypeIndex.WebApiService
                Dim rResult As New MethodResult
                If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, Me.EnforceDelete, rResult.ErrorMessage) Then
-                  If broadCastEvents Then Call Broadcast(IObjectEvents.zalbeRexAction.Deleting, ID)
+                  If broadCastEvents Then Call Broadcast(IObjectEvents.zalbeRexAction.Deleting, value)
                   rResult.Result = IMethodResult.MethodResultStatus.Good
                Else
                   rResult.Result = IMethodResult.MethodResultStatus.Exception

@@ -166,7 +166,7 @@ Partial Public Class Facility
                 myMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, myMethodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.RECORDDELETED, Me.ID)
+                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.RECORDDELETED, value)
                     End If
                     myMethodResult.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -1175,7 +1175,7 @@ Public Class FacilityDaysToArrive
                 Case ISystemArguments.ClientTypeIndex.Client, ISystemArguments.ClientTypeIndex.WebClient
                     myMethodResult = New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myMethodResult.ErrorMessage) = True Then
-                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         myMethodResult.Result = MethodResultStatus.Success
                     Else
                         myMethodResult.Result = MethodResultStatus.FailedCommidDbError

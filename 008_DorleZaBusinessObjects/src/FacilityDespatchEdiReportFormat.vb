@@ -607,7 +607,7 @@ Public Class FacilityDespatchEdiReportFormat
                 result = New MethodResult()
                 With result
                     If (mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage)) Then
-                        If (broadCastEvents) Then Me.Broadcast(IObjectEvents.zalbeRexAction.EXISTING_RECORD_DELETED, ID)
+                        If (broadCastEvents) Then Me.Broadcast(IObjectEvents.zalbeRexAction.EXISTING_RECORD_DELETED, value)
                         .Result = IMethodResult.MethodResultStatus.Success
                     Else
                         .Result = IMethodResult.MethodResultStatus.Failure

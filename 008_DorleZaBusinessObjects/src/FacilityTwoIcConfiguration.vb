@@ -843,7 +843,7 @@ Public Class FacilityTwoIcConfiguration
             Case ISystemArguments.ClientTypeIndex.WebServiceClient, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Dim mr = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mr.ErrorMessage) = True Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Remove, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Remove, value)
                     mr.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     mr.Result = IMethodResult.MethodResultStatus.Failed

@@ -800,7 +800,7 @@ Public Class FacilityType
                 ' ignoreWarnings and EnforceDelete.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.iDelete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.iDelete, value)
                     End If
                     mr.Result = IMethodResult.MethodResultStatus.Successful
                 Else

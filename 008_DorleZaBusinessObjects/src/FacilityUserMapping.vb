@@ -591,7 +591,7 @@ SaveRecordDbCommandCreateAddParameters(myDb, myDbCommand, bIsInsert)
             Case ISystemArguments.ClientTypeIndex.Client, ISystemArguments.ClientTypeIndex.AppServer
                 Dim resultObject As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, resultObject.ErrorMessage) = True Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     ' On Client and AppServer the provider does the delete, and the local
                     ' checks, children and audit are not run here.
                     resultObject.Result = IMethodResult.MethodResultStatus.Successful

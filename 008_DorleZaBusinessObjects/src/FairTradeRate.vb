@@ -828,7 +828,7 @@ Public Class FairTradeRate
                 If (mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) = True) Then
                     If (broadCastEvents) Then
 
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
 
                     result.Result = IMethodResult.MethodResultStatus.Successful

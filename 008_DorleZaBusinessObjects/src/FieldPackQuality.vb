@@ -610,7 +610,7 @@ Imports System.Data.Common
                 Dim ok As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result2.ErrorMessage)
                 If ok Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result2.Result = IMethodResult.MethodResultStatus.Successful
                 Else

@@ -1258,7 +1258,7 @@ Public Class FileObjectType
                                                          EnforceDelete,
                                                          serverSaveResult.ErrorMessage) Then
 
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, value)
                     serverSaveResult.Result = IMethodResult.MethodResultStatus.OK
 
                 Else

@@ -910,7 +910,7 @@ Public Class FixedLabelTemplate
 				Dim oResMethod As New MethodResult                                
                    If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, oResMethod.ErrorMessage) = True Then
 					If broadCastEvents Then
-						Broadcast(IObjectEvents.zalbeRexAction.rDeleteData, Me.ID)
+						Broadcast(IObjectEvents.zalbeRexAction.rDeleteData, value)
 					End If
 					oResMethod.Result = MethodResultStatus.Successful
 				Else

@@ -840,7 +840,7 @@ Public Class FreightCharge
                 Dim rtn As New MethodResult
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rtn.ErrorMessage) = True Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete_record, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete_record, value)
                     rtn.Result = IMethodResult.MethodResultStatus.success
                 Else
                     rtn.Result = IMethodResult.MethodResultStatus.results_error

@@ -774,7 +774,7 @@ Imports System.IO
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = MethodResultStatus.Success
                 Else

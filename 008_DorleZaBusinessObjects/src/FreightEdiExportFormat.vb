@@ -793,7 +793,7 @@
                 ' provider failure is reported as AddDuplicateFailure.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, MyBase.EnforceDelete, methodResultWebService.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, ID)
+                        Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     methodResultWebService.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Completed
                 Else

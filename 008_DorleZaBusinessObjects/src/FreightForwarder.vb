@@ -707,7 +707,7 @@ Imports System.Runtime.Serialization
                 Dim mr As New MethodResult
                 If oDalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mr.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.rsDelete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.rsDelete, value)
                     End If
                     mr.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -917,7 +917,7 @@ Public Class FreightLegInvoice
 			Case ISystemArguments.ClientTypeIndex.CLIENT_YODAAPI, ISystemArguments.ClientTypeIndex.CLIENT_PORTAL
 				Dim result As New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.ACTION_DELETE, ID)
+					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.ACTION_DELETE, value)
 					result.Result = IMethodResult.MethodResultStatus.METHODRESULT_SUCCESS
 				Else
 					result.Result = IMethodResult.MethodResultStatus.METHODRESULT_EXCEPTION_ERROR

@@ -842,7 +842,7 @@ Public Class FreightLegTemplate
                 Dim iMeth As New MethodResult
                 Dim iResult As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, iMeth.ErrorMessage)
                 If iResult = True Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     iMeth.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     iMeth.Result = IMethodResult.MethodResultStatus.FunctionalFailure

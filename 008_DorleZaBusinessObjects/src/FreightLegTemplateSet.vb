@@ -719,7 +719,7 @@ Public Class FreightLegTemplateSet
             Case ISystemArguments.ClientTypeIndex.WebClient, ISystemArguments.ClientTypeIndex.WinClient
                 Dim result2 As New Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result2.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID())
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     result2.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     result2.Result = IMethodResult.MethodResultStatus.Failed

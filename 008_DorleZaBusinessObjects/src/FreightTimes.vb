@@ -755,7 +755,7 @@ Imports DorleZa.FreshPlatformApiCommunication.FreshPlatformApiEnums
             Case ISystemArguments.ClientTypeIndex.RadThick, ISystemArguments.ClientTypeIndex.RadThin
                 lenClientTypeResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, lenClientTypeResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.rDeleteRecord, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.rDeleteRecord, value)
                     lenClientTypeResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     lenClientTypeResult.Result = IMethodResult.MethodResultStatus.ServerError

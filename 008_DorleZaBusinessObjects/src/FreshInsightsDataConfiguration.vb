@@ -1038,7 +1038,7 @@ Public Class FreshInsightsDataConfiguration
                 Dim methodResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, value)
                     End If
                     methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK
                 Else

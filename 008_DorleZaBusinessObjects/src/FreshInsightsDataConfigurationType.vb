@@ -657,7 +657,7 @@ Public Class FreshInsightsDataConfigurationType
                 Dim deleteResult As IMethodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, deleteResult.ErrorMessage) = True Then
                     If broadCastEvents = True Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     deleteResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else

@@ -871,7 +871,7 @@ Public Class FreshPlatformReportConfiguration
         If mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.Service OrElse mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.Web Then
             Dim providerResult As IMethodResult = New MethodResult
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
-                If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.rsDelete, ID)
+                If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.rsDelete, value)
                 providerResult.Result = IMethodResult.MethodResultStatus.OK
             Else
                 providerResult.Result = IMethodResult.MethodResultStatus.SystemError

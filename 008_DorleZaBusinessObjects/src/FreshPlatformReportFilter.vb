@@ -1040,7 +1040,7 @@ Public Class FreshPlatformReportFilter
             Case CType(ISystemArguments.ClientTypeIndex.WindowsService, ISystemArguments.ClientTypeIndex), ISystemArguments.ClientTypeIndex.WindowsServiceJustWCF
                 Dim r As New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, r.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.EventActionDelete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.EventActionDelete, value)
                     r.Result = MethodResultStatus.Ok
                 Else
                     r.Result = MethodResultStatus.ReadError

@@ -864,7 +864,7 @@ Public Class FruitLabel
                                                              Me.EnforceDelete,
                                                              .ErrorMessage) Then
                         If broadCastEvents Then
-                            Me.Broadcast(IObjectEvents.zalbeRexAction.DELETE, ID)
+                            Me.Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                         End If
                         .Result = IMethodResult.MethodResultStatus.OK
                     Else

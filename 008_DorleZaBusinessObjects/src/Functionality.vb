@@ -613,7 +613,7 @@ Imports System.Runtime.Serialization
 				Dim MethodResult As New Torvovia.Core.MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, MethodResult.ErrorMessage) Then
 					If broadCastEvents Then
-						Broadcast(IObjectEvents.zalbeRexAction.DeleteAction, ID)
+						Broadcast(IObjectEvents.zalbeRexAction.DeleteAction, value)
 					End If
 					MethodResult.Result = IMethodResult.MethodResultStatus.Success
 				Else

@@ -1036,7 +1036,7 @@ Public Class GSTRate
                 Dim radMethodResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, radMethodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     radMethodResult.Result = IMethodResult.MethodResultStatus.Success
 

@@ -802,7 +802,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
                Dim _methodResultSave As New Torvovia.Core.MethodResult
                If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, _methodResultSave.ErrorMessage) = True Then
                    If broadCastEvents = True Then
-                       Broadcast(IObjectEvents.zalbeRexAction.ItemDeleted, Me.ID)
+                       Broadcast(IObjectEvents.zalbeRexAction.ItemDeleted, value)
                    End If
                    _methodResultSave.Result = IMethodResult.MethodResultStatus.Success
                Else

@@ -655,7 +655,7 @@ Public Class GardeLinApiConnectionFacility : Inherits Torvovia.Core.BaseBusiness
 
         Dim result As IMethodResult = New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete, Me.ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete, value)
           result.Result = IMethodResult.MethodResultStatus.OK
         Else
           result.Result = IMethodResult.MethodResultStatus.RestServiceAccessError

@@ -899,7 +899,7 @@ Public Class GardeLinApiConnectionInwardReceiptCharacteristic
             Case ISystemArguments.ClientTypeIndex.WebClient, ISystemArguments.ClientTypeIndex.WebService
                 methResult = New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, methResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     methResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     methResult.Result = IMethodResult.MethodResultStatus.Exceptional

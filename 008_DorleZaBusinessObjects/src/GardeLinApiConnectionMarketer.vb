@@ -672,7 +672,7 @@ Imports System.Data.Common
                     Dim dataResult = New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, dataResult.ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.ActionDelete, Me.ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.ActionDelete, value)
                         End If
                         dataResult.Result = IMethodResult.MethodResultStatus.Successful
                     Else

@@ -769,7 +769,7 @@ Public Class GardeLinApiConnectionSohCharacteristic
             Case ISystemArguments.ClientTypeIndex.WebHostedApp, ISystemArguments.ClientTypeIndex.DesktopApp
                 Dim providerResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     providerResult.Result = MethodResultStatus.Ok
                 Else
                     providerResult.Result = MethodResultStatus.ProviderError

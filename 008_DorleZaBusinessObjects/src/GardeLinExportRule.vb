@@ -604,7 +604,7 @@ Public Class GardeLinExportRule
             Case ISystemArguments.ClientTypeIndex.Azure, ISystemArguments.ClientTypeIndex.SilverLight
                 Dim result As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     result.Result = IMethodResult.MethodResultStatus.Failed

@@ -1142,7 +1142,7 @@ Public Class Grade
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, oMR.ErrorMessage) = True Then
                     If broadCastEvents = True Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     oMR.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else

@@ -1200,7 +1200,7 @@ Public Class Grader : Inherits BaseBusinessClass
                 Dim res As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, res.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     res.Result = IMethodResult.MethodResultStatus.Successful
                 Else

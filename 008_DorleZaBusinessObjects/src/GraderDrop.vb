@@ -612,7 +612,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, broadCastEvents As
 		Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.Local, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.Remote
 			Dim mr As New Torvovia.Core.MethodResult
 			If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
-				If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, ID)
+				If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, value)
 				mr.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
 			Else
 				mr.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Failed

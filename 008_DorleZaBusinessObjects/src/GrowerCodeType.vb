@@ -900,7 +900,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                                                     EnforceDelete, _
                                                     result.ErrorMessage) Then
          If broadCastEvents Then
-           Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+           Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
          End If
          result.Result = IMethodResult.MethodResultStatus.Successful
        Else

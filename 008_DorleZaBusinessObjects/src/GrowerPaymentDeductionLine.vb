@@ -1062,7 +1062,7 @@ Public Class GrowerPaymentDeductionLine
 				Dim methodResult As IMethodResult = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
 					If broadCastEvents Then
-						Broadcast(IObjectEvents.zalbeRexAction.rDelete, ID)
+						Broadcast(IObjectEvents.zalbeRexAction.rDelete, value)
 					End If
 
 					methodResult.Result = IMethodResult.MethodResultStatus.Success

@@ -782,7 +782,7 @@ Public Class GrowerPaymentIncomeLine
                     Dim myResult As IMethodResult = New MethodResult()
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myResult.ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         End If
                         myResult.Result = IMethodResult.MethodResultStatus.Success
                     Else

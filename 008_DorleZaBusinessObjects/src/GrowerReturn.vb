@@ -697,7 +697,7 @@ Imports Torvovia.Core
                 Dim errMsg As New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, errMsg.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     errMsg.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK
                 Else

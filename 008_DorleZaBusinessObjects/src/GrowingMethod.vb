@@ -659,7 +659,7 @@ Public Class GrowingMethod
 
                 Dim methodResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.actionDelete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.actionDelete, value)
                     methodResult.Result = IMethodResult.MethodResultStatus.Ok
                 Else
                     methodResult.Result = IMethodResult.MethodResultStatus.SaveRecordFailed

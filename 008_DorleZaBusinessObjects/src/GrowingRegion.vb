@@ -648,7 +648,7 @@ Imports System.Data.SqlClient
                 Case ISystemArguments.ClientTypeIndex.WebClient, ISystemArguments.ClientTypeIndex.Service
                     Dim interimResultMethod As New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, interimResultMethod.ErrorMessage) Then
-                        If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         interimResultMethod.Result = IMethodResult.MethodResultStatus.Success
                     Else
                         interimResultMethod.Result = IMethodResult.MethodResultStatus.Error

@@ -932,7 +932,7 @@ Public Class HandlingUnit
             Case ISystemArguments.ClientTypeIndex.FreshPlatformApi, ISystemArguments.ClientTypeIndex.SaaSApi
                 _methodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, _methodResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     _methodResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     _methodResult.Result = IMethodResult.MethodResultStatus.ErrorOccurred

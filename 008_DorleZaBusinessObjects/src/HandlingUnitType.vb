@@ -710,7 +710,7 @@ Public Class HandlingUnitType : Inherits BaseBusinessClass : Implements ICharact
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Remove, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Remove, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else

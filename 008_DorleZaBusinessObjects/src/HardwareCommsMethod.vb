@@ -795,7 +795,7 @@ Public Class HardwareCommsMethod
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, convertResult.ErrorMessage) Then
 
-                    If broadCastEvents Then Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.DeleteAction, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.DeleteAction, value)
 
                     convertResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else

@@ -889,7 +889,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             Case ISystemArguments.ClientTypeIndex.AspNet, ISystemArguments.ClientTypeIndex.WebApi
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) = True Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Remove, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Remove, value)
                     result.Result = IMethodResult.MethodResultStatus.Pass
                 Else
                     result.Result = IMethodResult.MethodResultStatus.Error

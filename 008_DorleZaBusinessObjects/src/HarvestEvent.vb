@@ -815,7 +815,7 @@ UIHint("HiddenInput")>
       Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Windows_Service_Layer, ISystemArguments.ClientTypeIndex.Service_Mirror
         Dim returnMr As New MethodResult()
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, returnMr.ErrorMessage) Then
-          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           returnMr.Result = IMethodResult.MethodResultStatus.Success
         Else
           returnMr.Result = IMethodResult.MethodResultStatus.CouldNotSaveRecord

@@ -620,7 +620,7 @@ Public Class HarvestEventPickDate
                     Dim deleteResult As New MethodResult
                     If (mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, deleteResult.ErrorMessage)) Then
                         If (broadCastEvents) Then
-                            Broadcast(IObjectEvents.zalbeRexAction.remove, Me.ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.remove, value)
                         End If
                         deleteResult.Result = IMethodResult.MethodResultStatus.Success
                     Else

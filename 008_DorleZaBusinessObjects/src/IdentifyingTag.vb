@@ -793,7 +793,7 @@ Public Class IdentifyingTag
 																Me.EnforceDelete,
 																ret.ErrorMessage) Then
 					If broadCastEvents Then
-						Me.Broadcast(IObjectEvents.zalbeRexAction.rsaObjectDelete, Me.ID)
+						Me.Broadcast(IObjectEvents.zalbeRexAction.rsaObjectDelete, value)
 					End If
 					ret.Result = IMethodResult.MethodResultStatus.Success
 				Else

@@ -746,7 +746,7 @@ Public Class ImportProductMapping
                     Dim dataProviderResult As IMethodResult = New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, dataProviderResult.ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                         End If
                         dataProviderResult.Result = IMethodResult.MethodResultStatus.Complete
                     Else

@@ -658,7 +658,7 @@ Public Class InspectionLocation
                 Dim dataProviderMethodResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, dataProviderMethodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteAction, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteAction, value)
                     End If
                     dataProviderMethodResult.Result = IMethodResult.MethodResultStatus.OK
                 Else

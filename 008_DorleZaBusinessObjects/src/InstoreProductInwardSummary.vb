@@ -888,7 +888,7 @@ Public Class InstoreProductInwardSummary
             Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.RadHost, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.HostSetup
                 Dim hostResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, hostResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     hostResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     hostResult.Result = IMethodResult.MethodResultStatus.DbConstraintCheckFailure

@@ -609,7 +609,7 @@ Public Class InstoreProductPackedSummary
                 tempMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, tempMethodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     tempMethodResult.Result = IMethodResult.MethodResultStatus.Succeed
                 Else

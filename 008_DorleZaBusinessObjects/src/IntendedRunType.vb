@@ -587,7 +587,7 @@ Public Class IntendedRunType
             Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WebClient, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WebClientDemo
                 methodResult = New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, Torvovia.Interfaces.IDataObject), value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful
                 Else
                     methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.SystemError

@@ -934,7 +934,7 @@ Public Class InventoryImportFormat
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.DeleteAction, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.DeleteAction, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else

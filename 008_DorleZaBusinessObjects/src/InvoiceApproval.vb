@@ -651,7 +651,7 @@ Public Class InvoiceApproval
 			Case ISystemArguments.ClientTypeIndex.FreshWeb, ISystemArguments.ClientTypeIndex.FreshWin
 				Dim result As New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
-					If broadCastEvents Then Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.ActionDelete, Me.ID)
+					If broadCastEvents Then Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.ActionDelete, value)
 					result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
 				Else
 					result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.ServerError

@@ -944,7 +944,7 @@ Public Class InvoiceConfiguration
                      ISystemArguments.ClientTypeIndex.ClientServerTimebased
                     Dim msgResult As New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, msgResult.ErrorMessage) Then
-                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID())
+                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         msgResult.Result = IMethodResult.MethodResultStatus.Success
                     Else
                         msgResult.Result = IMethodResult.MethodResultStatus.RecordSaveError

@@ -733,7 +733,7 @@ Partial Public Class InvoiceNumberFormat
                 Dim lMethodResultValue As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, lMethodResultValue.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     lMethodResultValue.Result = IMethodResult.MethodResultStatus.OK
                 Else

@@ -937,7 +937,7 @@ Public Class InvoiceType
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings,
                     EnforceDelete, methodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     methodResult.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -675,7 +675,7 @@ Public Class InwardReceiptCharacteristic
                 Case ISystemArguments.ClientTypeIndex.Local, ISystemArguments.ClientTypeIndex.ExternalApply
                     Dim result As IMethodResult = New MethodResult
                     If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
-                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         result.Result = IMethodResult.MethodResultStatus.True
                     Else
                         result.Result = IMethodResult.MethodResultStatus.False

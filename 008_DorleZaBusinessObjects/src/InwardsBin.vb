@@ -739,7 +739,7 @@ Imports System.ComponentModel.DataAnnotations
       Case ISystemArguments.ClientTypeIndex.rsWindowsClient, ISystemArguments.ClientTypeIndex.rsWebClient
         Dim mr As New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           mr.Result = IMethodResult.MethodResultStatus.Success
         Else
           mr.Result = IMethodResult.MethodResultStatus.SaveFailed

@@ -859,7 +859,7 @@ Public Class InwardsBinLine
             Case ISystemArguments.ClientTypeIndex.Hybrid, ISystemArguments.ClientTypeIndex.SqlServer
                 Dim methodResult1 As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult1.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     methodResult1.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     methodResult1.Result = IMethodResult.MethodResultStatus.DatabaseError

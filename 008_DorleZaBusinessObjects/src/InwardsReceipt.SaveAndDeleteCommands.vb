@@ -210,7 +210,7 @@ Partial Public Class InwardsReceipt
         ' A failure from the provider comes back as a warning, not an error, so the caller can
         ' retry with ignoreWarnings set.
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, methodResult.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           methodResult.Result = IMethodResult.MethodResultStatus.OK
         Else
           methodResult.Result = IMethodResult.MethodResultStatus.WarningMessage

@@ -602,7 +602,7 @@ Public Class InwardsReceiptFileFormat
                 localMethodResult = New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, localMethodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
 
                     localMethodResult.Result = IMethodResult.MethodResultStatus.OK

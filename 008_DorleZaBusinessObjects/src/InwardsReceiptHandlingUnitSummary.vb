@@ -587,7 +587,7 @@ Public Class InwardsReceiptHandlingUnitSummary
             Case ISystemArguments.ClientTypeIndex.CAB, ISystemArguments.ClientTypeIndex.WCF
                 Dim result As New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                     result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK
                 Else
                     result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.EventError

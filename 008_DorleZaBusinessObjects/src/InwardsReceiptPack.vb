@@ -790,7 +790,7 @@ Public Class InwardsReceiptPack
                 Dim AppServerResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, AppServerResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.SOFT_DELETE, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.SOFT_DELETE, value)
                     End If
                     AppServerResult.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -678,7 +678,7 @@ Public Class InwardsReceiptPackagaingMaterialSummary
                 ret = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage)
 
                 If ret = True Then
-                    If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     result.Result = IMethodResult.MethodResultStatus.OK
                 Else
                     result.Result = IMethodResult.MethodResultStatus.[Error]

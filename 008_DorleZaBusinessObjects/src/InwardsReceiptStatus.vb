@@ -688,7 +688,7 @@ Public Class InwardsReceiptStatus
         Dim methodResult As IMethodResult = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
           If broadCastEvents Then
-						Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+						Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           End If
           methodResult.Result = IMethodResult.MethodResultStatus.Success
         Else

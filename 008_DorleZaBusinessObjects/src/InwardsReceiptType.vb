@@ -699,7 +699,7 @@ Public Class InwardsReceiptType
 
         If blnStatus Then
           If broadCastEvents = True Then
-            Me.Broadcast(IObjectEvents.zalbeRexAction.zalbeRexActionDelete, Me.ID)
+            Me.Broadcast(IObjectEvents.zalbeRexAction.zalbeRexActionDelete, value)
           End If
           deleteResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful
         Else

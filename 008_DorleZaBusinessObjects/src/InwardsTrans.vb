@@ -1192,7 +1192,7 @@ Public Class InwardsTrans
 		If mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.WinFormDataGateway OrElse mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.WinFormDirectClass Then
 			mr = New MethodResult
 			If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
-				If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.remove, ID)
+				If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.remove, value)
 				mr.Result = IMethodResult.MethodResultStatus.Ok
 			Else
 				mr.Result = IMethodResult.MethodResultStatus.SystemError

@@ -795,7 +795,7 @@ Public Class ItemBrand
 			Case ISystemArguments.ClientTypeIndex.ClientServer, ISystemArguments.ClientTypeIndex.MultiUser
 				Dim myMethodResult As IMethodResult = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, myMethodResult.ErrorMessage) Then
-					If broadCastEvents Then Broadcast(zalbeRexAction.Delete, Me.ID)
+					If broadCastEvents Then Broadcast(zalbeRexAction.Delete, value)
 					myMethodResult.Result = MethodResultStatus.Successful
 				Else
 					myMethodResult.Result = MethodResultStatus.Unknown

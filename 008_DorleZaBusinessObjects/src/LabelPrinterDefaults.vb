@@ -753,7 +753,7 @@ Public Class LabelPrinterDefaults
         ' The remote provider receives the current EnforceDelete flag, so a value left from
         ' earlier calls carries into this delete.
         If MyBase.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, loResult.ErrorMessage) Then
-          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleteRecord, ID)
+          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleteRecord, value)
           loResult.Result = MethodResultStatus.Success
         Else
           loResult.Result = MethodResultStatus.Failed

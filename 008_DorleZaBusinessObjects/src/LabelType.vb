@@ -863,7 +863,7 @@ Public Class LabelType
 
          Dim result As New MethodResult
          If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) = True Then
-           If broadCastEvents = True Then Me.Broadcast(IObjectEvents.zalbeRexAction.delete, Me.ID)
+           If broadCastEvents = True Then Me.Broadcast(IObjectEvents.zalbeRexAction.delete, value)
            result.Result = IMethodResult.MethodResultStatus.OK
          Else
            result.Result = IMethodResult.MethodResultStatus.SystemError

@@ -568,7 +568,7 @@ Imports DorleZa.RegistryWrappers
             Case ISystemArguments.ClientTypeIndex.AzureApi, ISystemArguments.ClientTypeIndex.FreshApiTestStub
                 mr = New MethodResult
                 If Me.msysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     mr.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     mr.Result = IMethodResult.MethodResultStatus.FailureDatabaseUpdate

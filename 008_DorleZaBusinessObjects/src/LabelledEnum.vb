@@ -525,7 +525,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, broadCastEvents As
             result = New MethodResult
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                 If broadCastEvents Then
-                    Broadcast(IObjectEvents.zalbeRexAction.deleting, ID)
+                    Broadcast(IObjectEvents.zalbeRexAction.deleting, value)
                 End If
                 result.Result = IMethodResult.MethodResultStatus.Complete
             Else

@@ -962,7 +962,7 @@ Imports Torvovia.Interfaces
                 Dim retState As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, retState.ErrorMessage) = True Then
                     If broadCastEvents Then
-                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     retState.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else

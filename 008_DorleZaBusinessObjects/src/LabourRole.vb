@@ -833,7 +833,7 @@ Public Class LabourRole
                 'Let the web service do all the work.
                 mtdResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mtdResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     mtdResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     mtdResult.Result = IMethodResult.MethodResultStatus.OperationFailed

@@ -743,7 +743,7 @@ Public Class LabourRoleOffset
                 mSysArgs.ClientType = Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WinClient Then
             deleteResult = New Torvovia.Core.MethodResult
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, deleteResult.ErrorMessage) Then
-                If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, ID)
+                If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                 deleteResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
             Else
                 deleteResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Failed

@@ -718,7 +718,7 @@ Public Class LabourTemplate
       Case ISystemArguments.ClientTypeIndex.SOAThinClient, ISystemArguments.ClientTypeIndex.SOAAdmin
         Dim result As New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           result.Result = IMethodResult.MethodResultStatus.Passed
         Else
           result.Result = IMethodResult.MethodResultStatus.ServerError

@@ -878,7 +878,7 @@ Public Class LabourTemplateRole
 				' EnforceDelete is passed through, so the provider receives the same enforce
 				' setting as the SQL path.
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, retMsg.ErrorMessage) Then
-					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 					retMsg.Result = IMethodResult.MethodResultStatus.Success
 				Else
 					retMsg.Result = IMethodResult.MethodResultStatus.DatabaseCoreException

@@ -543,7 +543,7 @@ Public Class LabourTemplateType
                 Dim returnResult As New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, returnResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.recordDelete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.recordDelete, value)
                     End If
                     returnResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else

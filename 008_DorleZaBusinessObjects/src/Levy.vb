@@ -677,7 +677,7 @@ Public Class Levy
             Case ISystemArguments.ClientTypeIndex.WCFButOperateLocally, ISystemArguments.ClientTypeIndex.WCFClient
                 ObjMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, ObjMethodResult.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.DeleteRecord, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     ObjMethodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful
                 Else
                     ObjMethodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.RemoteMessageEntryAlreadyFormatted

@@ -682,7 +682,7 @@ Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatu
             ' On the client types the remote provider performs the delete and its checks. The
             ' current EnforceDelete value is passed through to it.
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, resultDAL.ErrorMessage) Then
-               If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.AfterDelete, Me.ID)
+               If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.AfterDelete, value)
                resultDAL.Result = MethodResultStatus.Success
             Else
                resultDAL.Result = MethodResultStatus.DatabaseFailure

@@ -659,7 +659,7 @@ Public Class LocationColumn
                 Dim returnWCFValue As Torvovia.Core.MethodResult = New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, returnWCFValue.ErrorMessage) Then
                     If broadCastEvents Then
-                        MyBase.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, Me.ID)       '22/02/2017: Moved from Class Level for efficiency.
+                        MyBase.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)       '22/02/2017: Moved from Class Level for efficiency.
                     End If
                     returnWCFValue.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else

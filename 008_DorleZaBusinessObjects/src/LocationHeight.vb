@@ -750,7 +750,7 @@ Partial Public Class LocationHeight
                 Dim WCFResult As IMethodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, WCFResult.ErrorMessage) = True Then
                     If broadCastEvents = True Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     WCFResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else

@@ -787,7 +787,7 @@ Partial Public Class LocationHeightRacking
                 oResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, oResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     End If
                     oResult.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -445,7 +445,7 @@ Public Class LocationRoom
             Case ISystemArguments.ClientTypeIndex.WEBCLIENT, ISystemArguments.ClientTypeIndex.WEBSERVICECLIENT
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) = True Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, value)
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     result.Result = IMethodResult.MethodResultStatus.FailedDueToSystemError

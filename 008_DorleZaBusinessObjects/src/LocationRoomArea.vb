@@ -788,7 +788,7 @@ Public Class LocationRoomArea
                 Dim mr As New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, value)
                     End If
                     mr.Result = IMethodResult.MethodResultStatus.Successful
                 Else

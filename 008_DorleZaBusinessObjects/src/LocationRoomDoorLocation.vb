@@ -477,7 +477,7 @@ Public Class LocationRoomDoorLocation
 				Dim localResult As MethodResult = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, localResult.ErrorMessage) Then
 					If broadCastEvents Then
-						Broadcast(IObjectEvents.zalbeRexAction.DeletedRecord, Me.ID)
+						Broadcast(IObjectEvents.zalbeRexAction.DeletedRecord, value)
 					End If
 					localResult.Result = IMethodResult.MethodResultStatus.Success
 				Else

@@ -665,7 +665,7 @@ Partial Public Class LocationRoomOrientation
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) = True Then
 
                     If broadCastEvents = True Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
 
                     result.Result = MethodResultStatus.Success

@@ -822,7 +822,7 @@ Public Class LocationRoomRowCodePosition
                 ' EnforceDelete is passed through so the provider can apply the same
                 ' reactivate-or-delete rule.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, meth2.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteDataObject, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteDataObject, value)
                     meth2.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     meth2.Result = IMethodResult.MethodResultStatus.ErrorTryAgain

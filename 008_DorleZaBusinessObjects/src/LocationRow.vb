@@ -809,7 +809,7 @@ Public Class LocationRow
         Dim mr As Torvovia.Interfaces.IMethodResult = New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
           If broadCastEvents Then
-            Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.rsaOnDelete, ID)
+            Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.rsaOnDelete, value)
           End If
           mr.Result = IMethodResult.MethodResultStatus.Success
         Else

@@ -757,7 +757,7 @@ Public Class LocationRowToLocationColumn
             Case ISystemArguments.ClientTypeIndex.SmartClient, ISystemArguments.ClientTypeIndex.WebServiceServer
                 Dim ret As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, ret.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                     ret.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     ret.Result = IMethodResult.MethodResultStatus.Failed

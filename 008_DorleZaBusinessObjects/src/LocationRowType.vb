@@ -561,7 +561,7 @@ Public Class LocationRowType
             Case ISystemArguments.ClientTypeIndex.Local, ISystemArguments.ClientTypeIndex.GenericServer
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) = True Then
-                    If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                    If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     result.Result = IMethodResult.MethodResultStatus.Completed
                 Else
                     result.Result = IMethodResult.MethodResultStatus.Exception

@@ -647,7 +647,7 @@ Public Class Market
 		Case ISystemArguments.ClientTypeIndex.WCFProxyClient, ISystemArguments.ClientTypeIndex.ExternalClient
 			Dim serverResult As New MethodResult
 			If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, serverResult.ErrorMessage) Then
-				If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+				If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 				serverResult.Result = IMethodResult.MethodResultStatus.Success
 			Else
 				serverResult.Result = IMethodResult.MethodResultStatus.FailValidation

@@ -825,7 +825,7 @@ Public Class MarketStoreTaxInvoiceFormat
 			Case ISystemArguments.ClientTypeIndex.WinForms, ISystemArguments.ClientTypeIndex.Web
 				Dim result = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
-					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, ID)
+					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, value)
 					result.Result = IMethodResult.MethodResultStatus.Successful
 				Else
 					result.Result = IMethodResult.MethodResultStatus.GenericError

@@ -1304,7 +1304,7 @@ Public Class MarketVarietyDocs
             Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Service
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     result.Result = IMethodResult.MethodResultStatus.ProviderFailed

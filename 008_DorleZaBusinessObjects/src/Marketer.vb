@@ -798,7 +798,7 @@ Public Class Marketer
             Case ISystemArguments.ClientTypeIndex.Service, ISystemArguments.ClientTypeIndex.DesktopClientSelfHost
                 objResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, objResult.ErrorMessage) = True Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     objResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     objResult.Result = IMethodResult.MethodResultStatus.Failed

@@ -1173,7 +1173,7 @@ Public Class MarketerToCustomerGroup
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
                         ' Advise interested listeners that the record has been deleted
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else

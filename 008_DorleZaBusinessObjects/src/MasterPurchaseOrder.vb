@@ -2011,7 +2011,7 @@ Public Class MasterPurchaseOrder
 
                 methResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.zalbeRexDelete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.zalbeRexDelete, value)
                     methResult.Result = IMethodResult.MethodResultStatus.zalbeRexOK
                 Else
                     methResult.Result = IMethodResult.MethodResultStatus.zalbeRexError

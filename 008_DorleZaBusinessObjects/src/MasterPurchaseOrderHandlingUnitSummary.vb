@@ -716,7 +716,7 @@ Public Class MasterPurchaseOrderHandlingUnitSummary
             Case ISystemArguments.ClientTypeIndex.RemoteClient, ISystemArguments.ClientTypeIndex.Web
                 Dim deleteData As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, deleteData.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.SoftActionDelete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.SoftActionDelete, value)
                     deleteData.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     deleteData.Result = IMethodResult.MethodResultStatus.Exception

@@ -813,7 +813,7 @@ Public Class MasterPurchaseOrderOperationalCost : Inherits BaseBusinessClass
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -657,7 +657,7 @@ Public Class MasterPurchaseOrderPalletTypeSummary
                 retStatus = New Torvovia.Core.MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, retStatus.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     retStatus.Result = IMethodResult.MethodResultStatus.Success
                 Else

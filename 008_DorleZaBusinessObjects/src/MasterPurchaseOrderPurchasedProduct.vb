@@ -1096,7 +1096,7 @@ Case ISystemArguments.ClientTypeIndex.MobileComms, ISystemArguments.ClientTypeIn
 
 	result = New MethodResult
 	If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-		If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.OnDelete, ID)
+		If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.OnDelete, value)
 		result.Result = IMethodResult.MethodResultStatus.Success
 	Else
 		result.Result = IMethodResult.MethodResultStatus.DataProviderFail

@@ -695,7 +695,7 @@ Public Class MobileEntitySyncResult
 
                 oMethodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, oMethodResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.cDelete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.cDelete, value)
                     oMethodResult.Result = IMethodResult.MethodResultStatus.SUCCESS
                 Else
                     oMethodResult.Result = IMethodResult.MethodResultStatus.DATABASE_ERROR

@@ -789,7 +789,7 @@ Public Class MobileEntityType
             Case ISystemArguments.ClientTypeIndex.AppServer, ISystemArguments.ClientTypeIndex.LocalDB
                 Dim DeleteResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, DeleteResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleting, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleting, value)
                     DeleteResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     DeleteResult.Result = IMethodResult.MethodResultStatus.SaveFailed

@@ -694,7 +694,7 @@ Public Class MyobArJobNumber
                     mret = New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mret.ErrorMessage) Then
                         If broadCastEvents Then
-                            Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                            Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         End If
                         mret.Result = IMethodResult.MethodResultStatus.Success
                     Else

@@ -674,7 +674,7 @@ Public Class OfflineReceiptErrorAction : Inherits BaseBusinessClass
 			Case ISystemArguments.ClientTypeIndex.Wpf, ISystemArguments.ClientTypeIndex.Service
 				Dim result As New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.zalbeRexObjectDeleted, ID)
+					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.zalbeRexObjectDeleted, value)
 					result.Result = IMethodResult.MethodResultStatus.ResultOK
 				Else
 					result.Result = IMethodResult.MethodResultStatus.ResultException

@@ -745,7 +745,7 @@ Public Class OfflineReceiptSyncError
             Case ISystemArguments.ClientTypeIndex.WinForm, ISystemArguments.ClientTypeIndex.WebForm
                 Dim mresult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, mresult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     mresult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     mresult.Result = IMethodResult.MethodResultStatus.Failed

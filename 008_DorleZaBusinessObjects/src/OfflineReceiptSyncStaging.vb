@@ -627,7 +627,7 @@ Partial Public Class OfflineReceiptSyncStaging
                 Dim myGenericResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myGenericResult.ErrorMessage) Then
                     If broadCastEvents = True Then  'If we choose then send the edit message 
-                        Broadcast(IObjectEvents.zalbeRexAction.delete, Me.ID)                  'Broadcast the save data change
+                        Broadcast(IObjectEvents.zalbeRexAction.delete, value)                  'Broadcast the save data change
                     End If
                     myGenericResult.Result = MethodResultStatus.Success
                 Else

@@ -574,7 +574,7 @@ Public Class OfflineReceiptSyncStatus
                 Dim resx As New MethodResult
                 With resx
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
-                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         .Result = IMethodResult.MethodResultStatus.Sucessful
                     Else
                         .Result = IMethodResult.MethodResultStatus.FailedWithException

@@ -1355,7 +1355,7 @@ Public Class OnlineBankingCode
             ' provider and only maps its answer to a result.
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methResult.ErrorMessage) Then
                 If broadCastEvents Then
-                    Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, ID)
+                    Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                 End If
                 methResult.Result = MethodResultStatus.Success
             Else

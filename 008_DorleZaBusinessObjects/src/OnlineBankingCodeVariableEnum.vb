@@ -507,7 +507,7 @@ Public Class OnlineBankingCodeVariableEnum
                 methodResults = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResults.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Removed, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Removed, value)
                     End If
                     methodResults.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -882,7 +882,7 @@ Public Class OperationalCostCharacteristic
                                                                            mrResult.ErrorMessage),
                                         IMethodResult.MethodResultStatus.OK, IMethodResult.MethodResultStatus.CommunicationError)
                 If mrResult.Result = IMethodResult.MethodResultStatus.OK AndAlso broadCastEvents Then
-                    Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, ID)
+                    Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                 End If
                 Return mrResult
         End Select

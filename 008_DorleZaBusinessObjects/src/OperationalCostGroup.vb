@@ -599,7 +599,7 @@ Public Class OperationalCostGroup
 				' Call the Data Provider through SysArgs
 				Dim mr As IMethodResult = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
-					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 					mr.Result = IMethodResult.MethodResultStatus.Success
 				Else
 					mr.Result = IMethodResult.MethodResultStatus.[Error]

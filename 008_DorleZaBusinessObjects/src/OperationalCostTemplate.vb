@@ -775,7 +775,7 @@ Public Class OperationalCostTemplate
             Case ISystemArguments.ClientTypeIndex.WeldeMexDesktopLib, ISystemArguments.ClientTypeIndex.WeldeMexWebLib
                 Dim result2 As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result2.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                     result2.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     result2.Result = IMethodResult.MethodResultStatus.Unsuccessful

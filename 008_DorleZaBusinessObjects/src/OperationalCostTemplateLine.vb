@@ -905,7 +905,7 @@ Public Class OperationalCostTemplateLine
             Case ISystemArguments.ClientTypeIndex.WebClientIIS, ISystemArguments.ClientTypeIndex.WebClientAzure
                 Dim toResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, toResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     toResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     toResult.Result = IMethodResult.MethodResultStatus.WebRequestFailed

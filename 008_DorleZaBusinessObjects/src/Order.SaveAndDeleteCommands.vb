@@ -328,7 +328,7 @@ Partial Public Class Order
                 ' failure text is returned through result.ErrorMessage.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else

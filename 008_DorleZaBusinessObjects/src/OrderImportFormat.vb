@@ -658,7 +658,7 @@ Public Class OrderImportFormat
                 Dim methodResult1 As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, methodResult1.ErrorMessage) Then
                     If broadCastEvents = True Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     methodResult1.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -583,7 +583,7 @@ Partial Public Class OrderLine
                 b = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, oMethodResult.ErrorMessage)
                 If b Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                     End If
                     oMethodResult.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -670,7 +670,7 @@ Public Class OrderLinePalletIndicator
             Case ISystemArguments.ClientTypeIndex.ClientServerRemotingServer, ISystemArguments.ClientTypeIndex.ProvidesDalvaVanServices
                 With New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, .ErrorMessage) Then
-                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         .Result = IMethodResult.MethodResultStatus.Successful
                     Else
                         .Result = IMethodResult.MethodResultStatus.Failed

@@ -598,7 +598,7 @@ Public Class OrderMarketClearances
             Case ISystemArguments.ClientTypeIndex.EmbeddedSQL, ISystemArguments.ClientTypeIndex.WebServiceSQL
                 Dim methodresult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodresult.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     methodresult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     methodresult.Result = IMethodResult.MethodResultStatus.WebServiceCommsError

@@ -1111,7 +1111,7 @@ WHERE OrderTemplateId = @OrderTemplateId and IsOrderedProduct = @IsOrderedProduc
          Case ISystemArguments.ClientTypeIndex.WCF, ISystemArguments.ClientTypeIndex.Dapper
             Dim proxyResult As MethodResult = New MethodResult()
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, proxyResult.ErrorMessage) Then
-                If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete,ID)
+                If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete,value)
                 proxyResult.Result = IMethodResult.MethodResultStatus.Success
             Else
                 proxyResult.Result = IMethodResult.MethodResultStatus.ProxyFailure

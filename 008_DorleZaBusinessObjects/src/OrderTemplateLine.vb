@@ -967,7 +967,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                 myResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.RowDeleted, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.RowDeleted, value)
                     End If
                     myResult.Result = IMethodResult.MethodResultStatus.Success
                 Else

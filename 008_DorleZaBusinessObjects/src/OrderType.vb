@@ -628,7 +628,7 @@ Public Class OrderType
             Case ISystemArguments.ClientTypeIndex.WebApp, ISystemArguments.ClientTypeIndex.WebService
                 myMeth = New MethodResult()
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, myMeth.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     myMeth.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     myMeth.Result = IMethodResult.MethodResultStatus.DataProviderFailed

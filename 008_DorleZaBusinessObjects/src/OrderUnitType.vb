@@ -590,7 +590,7 @@ Public Class OrderUnitType
                 result = New Torvovia.Core.MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Good
                 Else

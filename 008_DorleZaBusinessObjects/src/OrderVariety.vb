@@ -666,7 +666,7 @@ Public Class OrderVariety
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, WCFresult.ErrorMessage) = True Then
 
                     If broadCastEvents = True Then
-                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     WCFresult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else

@@ -192,7 +192,7 @@ Partial Public Class OrderVersion
                     'If the record has been successfully deleted then we will want
                     '(provided we have been requested) to broadcast the fact that
                     'the record has been deleted
-                    If broadCastEvents = True Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents = True Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     MR.Result = MethodResultStatus.Success
                 Else
                     MR.Result = MethodResultStatus.DeleteFailure

@@ -1615,7 +1615,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
 		Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Mobile
 			Dim oResult As New Torvovia.Core.MethodResult
 			If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, oResult.ErrorMessage) Then
-				If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, ID)
+				If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
 				oResult.Result = IMethodResult.MethodResultStatus.Successful
 			Else
 				oResult.Result = IMethodResult.MethodResultStatus.Unsuccessful

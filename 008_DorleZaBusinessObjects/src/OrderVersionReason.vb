@@ -675,7 +675,7 @@ End Function
       Case ISystemArguments.ClientTypeIndex.Server, ISystemArguments.ClientTypeIndex.SingleTierClient
         dmrResult = New MethodResult
         If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, dmrResult.ErrorMessage) = True Then
-          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.PreDelete, Me.ID)
+          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.PreDelete, value)
           dmrResult.Result = IMethodResult.MethodResultStatus.Successful
         Else
           dmrResult.Result = IMethodResult.MethodResultStatus.FailedAtClientTier

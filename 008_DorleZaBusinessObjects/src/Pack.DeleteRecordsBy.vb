@@ -277,7 +277,7 @@ Partial Public Class Pack
 					myMethodResult.ErrorMessage) Then
 					' Broadcast that the task needs to be refreshed.
 					If broadCastEvents Then
-						Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+						Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 					End If
 					myMethodResult.Result = IMethodResult.MethodResultStatus.Successful
 

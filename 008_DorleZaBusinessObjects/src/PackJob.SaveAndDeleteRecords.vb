@@ -513,7 +513,7 @@ Partial Public Class PackJob
                 ' failure through ErrorMessage.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, oReturn.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     End If
                     oReturn.Result = IMethodResult.MethodResultStatus.OK
                 Else

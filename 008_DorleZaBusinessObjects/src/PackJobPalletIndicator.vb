@@ -891,7 +891,7 @@ Public Class PackJobPalletIndicator
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.zalbeRexActionDelete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.zalbeRexActionDelete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -813,7 +813,7 @@ Inherits BaseBusinessClass
             oResult = New MethodResult
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, oResult.ErrorMessage) Then
                ' Yes thus Broadcast the Event
-               If broadCastEvents Then Broadcast(zalbeRexAction.DeleteRecord, Me.ID)
+               If broadCastEvents Then Broadcast(zalbeRexAction.DeleteRecord, value)
                oResult.Result = Success
             Else
                oResult.Result = FailedDueToBusinessRuleException

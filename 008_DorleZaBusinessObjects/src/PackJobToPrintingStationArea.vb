@@ -746,7 +746,7 @@ Public Class PackJobToPrintingStationArea
                 Dim methRet As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, Me.EnforceDelete, methRet.ErrorMessage) Then
 
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.RecordDelete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.RecordDelete, value)
 
                     methRet.Result = IMethodResult.MethodResultStatus.Complete
                 Else

@@ -623,7 +623,7 @@ Public Class PackStatus
       Case ISystemArguments.ClientTypeIndex.SoftLoad, ISystemArguments.ClientTypeIndex.MultiUserSoftLoad
         Dim lresult As New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, lresult.ErrorMessage) Then
-          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.DELETE, Me.ID)
+          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
           lresult.Result = IMethodResult.MethodResultStatus.Successful
         Else
           lresult.Result = IMethodResult.MethodResultStatus.DatabaseError

@@ -951,7 +951,7 @@ Public Class PackType
                 With iMethodResult
                     If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.delete, Me.ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                         End If
                         .Result = IMethodResult.MethodResultStatus.Success
                     Else

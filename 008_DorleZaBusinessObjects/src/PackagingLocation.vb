@@ -791,7 +791,7 @@ Public Class PackagingLocation
       m = New MethodResult
       If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, m.ErrorMessage) Then
         If broadCastEvents Then
-          Me.Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+          Me.Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
         End If
         m.Result = IMethodResult.MethodResultStatus.Success
       Else

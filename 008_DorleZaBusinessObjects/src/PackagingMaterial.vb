@@ -1402,7 +1402,7 @@ Public Class PackagingMaterial
                 Dim rsltObjectType As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rsltObjectType.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
 
                     rsltObjectType.Result = IMethodResult.MethodResultStatus.Successful

@@ -832,7 +832,7 @@ Public Class PackagingMaterialInventory
                 ' EnforceDelete is passed to it.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, iMethodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                     End If
                     iMethodResult.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -2232,7 +2232,7 @@ End Property
       Case ISystemArguments.ClientTypeIndex.MVC16s, ISystemArguments.ClientTypeIndex.MVC32r
         mr = New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
-          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.eRadDelete, Me.ID)
+          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.eRadDelete, value)
           mr.Result = IMethodResult.MethodResultStatus.Success
         Else
           mr.Result = IMethodResult.MethodResultStatus.WCFErrorOnCrud

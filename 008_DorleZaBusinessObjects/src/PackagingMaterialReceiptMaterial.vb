@@ -947,7 +947,7 @@ Public Class PackagingMaterialReceiptMaterial
             ' ======================================
             Dim iMethodResult As New Torvovia.Core.MethodResult
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, iMethodResult.ErrorMessage) Then
-                If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.objectDeleted, Me.ID)
+                If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.objectDeleted, value)
                 iMethodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
             Else
                 iMethodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.DataStoreFailure

@@ -1318,7 +1318,7 @@ Public Class PackagingMaterialSet
             Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WinForms, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.TabletPC
                 Dim result As IMethodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.saDelete, ID)
+                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.saDelete, value)
                     result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful
                 Else
                     result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Failed

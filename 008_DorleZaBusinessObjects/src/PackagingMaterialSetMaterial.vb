@@ -889,7 +889,7 @@ Public Class PackagingMaterialSetMaterial
         Case ISystemArguments.ClientTypeIndex.Service, ISystemArguments.ClientTypeIndex.WebClient
           Dim methRes As New MethodResult
           If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methRes.ErrorMessage) Then
-            If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+            If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
             methRes.Result = MethodResultStatus.Success
           Else
             methRes.Result = MethodResultStatus.DeleteRecordUnsuccessful

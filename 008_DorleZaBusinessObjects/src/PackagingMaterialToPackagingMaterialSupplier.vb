@@ -805,7 +805,7 @@ Public Class PackagingMaterialToPackagingMaterialSupplier
                 ' The provider receives EnforceDelete and ignoreWarnings as set on this
                 ' instance and call.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, jsonDeleteResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     jsonDeleteResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     jsonDeleteResult.Result = IMethodResult.MethodResultStatus.FailedWithError

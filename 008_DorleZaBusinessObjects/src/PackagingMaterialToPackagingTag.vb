@@ -758,7 +758,7 @@ Public Class PackagingMaterialToPackagingTag
                 Dim rdpRes As New MethodResult
                 With rdpRes
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rdpRes.ErrorMessage) Then
-                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.delete_item, ID)
+                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.delete_item, value)
                         .Result = IMethodResult.MethodResultStatus.Success
                     Else
                         .Result = IMethodResult.MethodResultStatus.Failure

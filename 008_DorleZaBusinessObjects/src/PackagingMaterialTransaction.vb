@@ -770,7 +770,7 @@ Public Class PackagingMaterialTransaction
         Dim bResultRemote As New MethodResult
         If Me.mSysArgs.DalvaVanProvider.DeleteRecord(DirectCast(Me, Torvovia.Interfaces.IDataObject), value, ignoreWarnings, Me.EnforceDelete, bResultRemote.ErrorMessage) Then
           If broadCastEvents = True Then
-            Me.Broadcast(IObjectEvents.zalbeRexAction.itemDeleted, Me.ID)
+            Me.Broadcast(IObjectEvents.zalbeRexAction.itemDeleted, value)
           End If
           bResultRemote.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
         Else

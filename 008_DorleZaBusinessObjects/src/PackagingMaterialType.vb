@@ -584,7 +584,7 @@ Public Class PackagingMaterialType : Inherits Torvovia.Core.BaseBusinessClass
                 Dim r As IMethodResult
                 r = New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, r.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     r.Result = IMethodResult.MethodResultStatus.OK
                 Else
                     r.Result = IMethodResult.MethodResultStatus.SaveError

@@ -873,7 +873,7 @@ Public Class PackagingPurchaseOrders
             Case ISystemArguments.ClientTypeIndex.CL_DESKTOP, ISystemArguments.ClientTypeIndex.CL_UNITTEST
                 Dim rtn As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, rtn.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.record_deleted, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.record_deleted, value)
                     rtn.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     rtn.Result = IMethodResult.MethodResultStatus.Failed

@@ -858,7 +858,7 @@ Public Class PackagingPurchaseOrdersToPackagingMaterial
                 retResult = New MethodResult
                 If (mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, retResult.ErrorMessage)) Then
                     If (broadCastEvents) Then
-                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, ID)
+                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     retResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else

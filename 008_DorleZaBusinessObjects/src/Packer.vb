@@ -840,7 +840,7 @@ Public Class Packer
             Case ISystemArguments.ClientTypeIndex.Winform, ISystemArguments.ClientTypeIndex.WebApi
                 Dim mr As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.actionDelete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.actionDelete, value)
                     mr.Result = IMethodResult.MethodResultStatus.ResultOk
                 Else
                     mr.Result = IMethodResult.MethodResultStatus.ServerError

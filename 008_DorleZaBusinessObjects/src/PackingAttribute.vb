@@ -988,7 +988,7 @@ Imports DorleZa.Models
             Case ISystemArguments.ClientTypeIndex.API, ISystemArguments.ClientTypeIndex.SERVICE
                 With New MethodResult
                     If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, .ErrorMessage) Then
-                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         .Result = IMethodResult.MethodResultStatus.Successful
                     Else
                         .Result = IMethodResult.MethodResultStatus.ServerError

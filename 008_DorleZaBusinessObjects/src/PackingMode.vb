@@ -606,7 +606,7 @@ Public Class PackingMode
                 deleteResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, deleteResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.rDelete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.rDelete, value)
                     End If
                     deleteResult.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -721,7 +721,7 @@ Public Class PackoutReportFormat
                 Dim mr As New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     mr.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else

@@ -1003,7 +1003,7 @@ Public Class PackoutReportText
                 Dim deleteMethod = New MethodResult
                 If (mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, deleteMethod.ErrorMessage)) Then
 
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 
                     deleteMethod.Result = IMethodResult.MethodResultStatus.OK
                 Else

@@ -37,7 +37,7 @@ Partial Public Class Packrun
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete,
                                                          returnValue.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     returnValue.Result = IMethodResult.MethodResultStatus.Successful
                 Else

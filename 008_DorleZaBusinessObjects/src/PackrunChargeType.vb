@@ -1393,7 +1393,7 @@ Public Class PackrunChargeType
                            )
                     ' Deletes through the remote provider broadcast only when the provider
                     ' reports success.
-                    If .Result = IMethodResult.MethodResultStatus.Success AndAlso broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DataDeleted, ID)
+                    If .Result = IMethodResult.MethodResultStatus.Success AndAlso broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DataDeleted, value)
                 End With
                 Return oResult
 

@@ -601,7 +601,7 @@ Imports DorleZa.DapperObjects
                 Case ISystemArguments.ClientTypeIndex.WebClient, ISystemArguments.ClientTypeIndex.WcfClient
                     Dim r As New MethodResult
                     If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, r.ErrorMessage) Then
-                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         r.Result = IMethodResult.MethodResultStatus.Successful
                     Else
                         r.Result = IMethodResult.MethodResultStatus.Unsuccessful

@@ -620,7 +620,7 @@ Public Class PackrunCreationFrequency
             Case ISystemArguments.ClientTypeIndex.Mobile, ISystemArguments.ClientTypeIndex.Cms
                 result = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, MyBase.EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.SoftDelete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.SoftDelete, value)
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     result.Result = IMethodResult.MethodResultStatus.Fail

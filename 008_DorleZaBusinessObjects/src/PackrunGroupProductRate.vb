@@ -721,7 +721,7 @@ Public Class PackrunGroupProductRate
                 result = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.delRec, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.delRec, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -926,7 +926,7 @@ Public Class PackrunInvoicePackagingLine
 			Case ISystemArguments.ClientTypeIndex.RepSys, ISystemArguments.ClientTypeIndex.MultiUserRepSys
 				Dim myResult = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myResult.ErrorMessage) Then
-					If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, Me.ID)
+					If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
 					myResult.Result = IMethodResult.MethodResultStatus.Success
 				Else
 					myResult.Result = IMethodResult.MethodResultStatus.Failure

@@ -1558,7 +1558,7 @@ Partial Public Class PackrunInvoicePeriod
                 Dim lResult As New MethodResult
                 'Package and Send the operation so its executed on the database server
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, lResult.ErrorMessage) = True Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     lResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     lResult.Result = IMethodResult.MethodResultStatus.Fail

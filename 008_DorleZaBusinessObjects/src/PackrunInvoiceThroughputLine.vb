@@ -980,7 +980,7 @@ Partial Public Class PackrunInvoiceThroughputLine
             Case iSystemArguments.ClientTypeIndex.WinCommFoundationClient, iSystemArguments.ClientTypeIndex.WebDesktop
                 Dim rtnVal As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rtnVal.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     rtnVal.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     rtnVal.Result = IMethodResult.MethodResultStatus.DatabaseError

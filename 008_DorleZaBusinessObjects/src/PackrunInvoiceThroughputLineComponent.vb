@@ -605,7 +605,7 @@ Imports System.ComponentModel.DataAnnotations
             Case ISystemArguments.ClientTypeIndex.ApplicationServerClientType, ISystemArguments.ClientTypeIndex.DirectConnectionType
                 myResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     myResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     myResult.Result = IMethodResult.MethodResultStatus.Failure

@@ -648,7 +648,7 @@ Public Class PackrunPaymentType
 				With x
 					If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
 						If broadCastEvents Then
-							Broadcast(IObjectEvents.zalbeRexAction.rDelete, Me.ID)
+							Broadcast(IObjectEvents.zalbeRexAction.rDelete, value)
 						End If
 						.Result = IMethodResult.MethodResultStatus.Success
 					Else

@@ -861,7 +861,7 @@ Public Class PackrunProductRate
             Case ISystemArguments.ClientTypeIndex.Winforms, ISystemArguments.ClientTypeIndex.Web
                 myResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, myResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     myResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     myResult.Result = IMethodResult.MethodResultStatus.[Error]

@@ -824,7 +824,7 @@ Public Class PackrunQcLot
                 Dim _methodResult As MethodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, _methodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     End If
 
                     _methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful

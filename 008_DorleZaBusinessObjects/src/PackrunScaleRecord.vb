@@ -673,7 +673,7 @@ Public Class PackrunScaleRecord
                     Dim methodResult As New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
                         If broadCastEvents Then
-                            Me.Broadcast(IObjectEvents.zalbeRexAction.delete, Me.ID)
+                            Me.Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                         End If
                         methodResult.Result = IMethodResult.MethodResultStatus.Success
                     Else

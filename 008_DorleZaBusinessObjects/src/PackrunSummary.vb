@@ -983,7 +983,7 @@ Public Class PackrunSummary
                 Dim res As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, res.ErrorMessage) Then
                     If broadCastEvents Then
-                        MyBase.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, Me.ID)
+                        MyBase.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     End If
                     res.Result = MethodResultStatus.ok
                 Else

@@ -557,7 +557,7 @@ Imports System.Runtime.Serialization
             Case ISystemArguments.ClientTypeIndex.ClientServer, ISystemArguments.ClientTypeIndex.Web
                 Dim MRDeleteRecord As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, MRDeleteRecord.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     MRDeleteRecord.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     MRDeleteRecord.Result = IMethodResult.MethodResultStatus.NotSaved

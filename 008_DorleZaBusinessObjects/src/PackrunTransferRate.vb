@@ -787,7 +787,7 @@ Imports System.ComponentModel.DataAnnotations
                     Dim providerResult As New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.objectDeleted, Me.ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.objectDeleted, value)
                         End If
                         providerResult.Result = IMethodResult.MethodResultStatus.Success
                     Else

@@ -490,7 +490,7 @@ Partial Public Class Pallet
                 ' rule as the local path.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, serverMethodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     serverMethodResult.Result = IMethodResult.MethodResultStatus.Success
                 Else

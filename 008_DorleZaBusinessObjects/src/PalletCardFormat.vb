@@ -1494,7 +1494,7 @@ Public Class PalletCardFormat
                 With myRes
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, value)
                         End If
                         .Result = IMethodResult.MethodResultStatus.Success
                     Else

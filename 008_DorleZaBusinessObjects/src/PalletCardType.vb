@@ -591,7 +591,7 @@ Public Class PalletCardType
             Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Ios
                 Dim m As New Torvovia.Core.MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, m.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Remove, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Remove, value)
                     m.Result = MethodResultStatus.Successful
                 Else
                     m.Result = MethodResultStatus.Error

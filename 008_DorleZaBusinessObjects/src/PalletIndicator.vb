@@ -756,7 +756,7 @@ Public Class PalletIndicator
                 ' /// Simply call the data layer, return the error messages collection, and define the event raised
                 Dim mr As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     mr.Result = MethodResultStatus.Successful
                 Else
                     mr.Result = MethodResultStatus.FailedCheckErrorProperty

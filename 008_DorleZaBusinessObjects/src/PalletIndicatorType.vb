@@ -1348,7 +1348,7 @@ Public Class PalletIndicatorType
             Case Is = ISystemArguments.ClientTypeIndex.RestClient, ISystemArguments.ClientTypeIndex.WpfClient
                 Dim methresult As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, methresult.ErrorMessage) = True Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     methresult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     methresult.Result = IMethodResult.MethodResultStatus.Failed

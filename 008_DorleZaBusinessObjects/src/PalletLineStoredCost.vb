@@ -866,7 +866,7 @@ Partial Public Class PalletLineStoredCost
                 Dim bOK As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, oMResult.ErrorMessage)
                 If bOK Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     oMResult.Result = IMethodResult.MethodResultStatus.Success
                 Else

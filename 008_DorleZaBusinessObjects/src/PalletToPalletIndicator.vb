@@ -664,7 +664,7 @@ Imports System.Text
                 Dim webresult As New MethodResult
                 If (mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, webresult.ErrorMessage)) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     webresult.Result = IMethodResult.MethodResultStatus.Success
                 Else

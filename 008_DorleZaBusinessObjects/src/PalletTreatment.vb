@@ -745,7 +745,7 @@ Public Class PalletTreatment
                 delRes = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, delRes.ErrorMessage) Then
                     If broadCastEvents Then _
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     delRes.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     delRes.Result = IMethodResult.MethodResultStatus.ValidationError

@@ -613,7 +613,7 @@ Imports DorleZa.Models
             result = New MethodResult
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                If broadCastEvents Then
-                  Me.Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, ID)
+                  Me.Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, value)
                End If
                result.Result = IMethodResult.MethodResultStatus.Success
             Else

@@ -1606,7 +1606,7 @@ End Function
                 ' dependency checks and the delete.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, objMethodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.DELETE, Me.ID)
+                        Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.DELETE, value)
                     End If
 
                     objMethodResult.Result = MethodResultStatus.Successful

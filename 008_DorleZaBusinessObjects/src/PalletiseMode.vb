@@ -908,7 +908,7 @@ Public Class PalletiseMode
                 Case ISystemArguments.ClientTypeIndex.Radcard, ISystemArguments.ClientTypeIndex.SQLClient
                     result = New MethodResult()
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteRow, ID)
+                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteRow, value)
                         result.Result = IMethodResult.MethodResultStatus.Success
                         Return result
                     Else

@@ -742,7 +742,7 @@ Public Class PaymentAccountOperationalCost
                 Dim Results As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, Results.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.DeletePermanent, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.DeletePermanent, value)
                     End If
                     Results.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -1075,7 +1075,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
             errorResult = New MethodResult
             If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, errorResult.ErrorMessage) Then
                 If broadCastEvents Then
-                    Me.Broadcast(IObjectEvents.zalbeRexAction.rDelete, Me.ID)
+                    Me.Broadcast(IObjectEvents.zalbeRexAction.rDelete, value)
                 End If
                 errorResult.Result = IMethodResult.MethodResultStatus.OK
             Else

@@ -913,7 +913,7 @@ Public Class PaymentAccountSubsidy
 				' Client - Server
 				Dim methodResult2 As IMethodResult = New MethodResult()
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult2.ErrorMessage) Then
-					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, ID)
+					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
 					methodResult2.Result = IMethodResult.MethodResultStatus.Success
 				Else
 					methodResult2.Result = IMethodResult.MethodResultStatus.DataProviderError

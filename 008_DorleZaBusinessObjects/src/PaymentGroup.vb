@@ -718,7 +718,7 @@ Public Class PaymentGroup
             Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WebService
                 Dim result As New MethodResult
                 If (mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage)) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, value)
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     result.Result = IMethodResult.MethodResultStatus.Exception

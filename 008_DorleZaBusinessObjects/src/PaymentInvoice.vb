@@ -1061,7 +1061,7 @@ Public Property PaymentAdviceEmailed As Boolean
                    ' Wcf and Web clients delegate the delete and broadcast only when the provider
                    ' reports success.
                    If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, res.ErrorMessage) Then
-                       If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.sIsDeleted, Me.ID)
+                       If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.sIsDeleted, value)
                        res.Result = IMethodResult.MethodResultStatus.Pass
                    Else
                        res.Result = IMethodResult.MethodResultStatus.Fail

@@ -1339,7 +1339,7 @@ Partial Public Class PaymentInvoiceCostLine
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, errmsg) Then
                     remoteResult.ErrorMessage = errmsg
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                     End If
                     remoteResult.Result = IMethodResult.MethodResultStatus.Success
                 Else

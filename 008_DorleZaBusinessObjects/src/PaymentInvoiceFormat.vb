@@ -622,7 +622,7 @@ Public Class PaymentInvoiceFormat
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rcMsg2.ErrorMessage) Then
 
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.OnAfterDelete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.OnAfterDelete, value)
                     End If
                     rcMsg2.Result = MethodResultStatus.Success
 

@@ -1567,7 +1567,7 @@ Public Class PaymentInvoiceLine
                     Dim methodResult As IMethodResult = New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
                         If broadCastEvents Then
-                            Call Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                            Call Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                         End If
                         methodResult.Result = MethodResultStatus.Success
                     Else

@@ -759,7 +759,7 @@ Required(ErrorMessage:="Code is required")> Public Property PaymentLevelCode As 
                 Dim rc As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rc.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     rc.Result = IMethodResult.MethodResultStatus.Successful
                 Else

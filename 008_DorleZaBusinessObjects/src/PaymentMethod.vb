@@ -988,7 +988,7 @@ Public Class PaymentMethod
             Case ISystemArguments.ClientTypeIndex.WindowsClient, ISystemArguments.ClientTypeIndex.WebClient
                 Dim myReturnValue As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myReturnValue.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     myReturnValue.Result = MethodResultStatus.Successful
                 Else
                     myReturnValue.Result = MethodResultStatus.Failed

@@ -1363,7 +1363,7 @@ Public Class PaymentPool
         bOK = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mr.ErrorMessage)
 
         If bOK Then
-          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           mr.Result = IMethodResult.MethodResultStatus.Success
         Else
           mr.Result = IMethodResult.MethodResultStatus.DataProviderFailed

@@ -871,7 +871,7 @@ Imports Torvovia.Interfaces
 				' Don't need to IsNotNewTest
 				Dim result As New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.actionDelete, ID)
+					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.actionDelete, value)
 					result.Result = IMethodResult.MethodResultStatus.OK
 				Else
 					result.Result = IMethodResult.MethodResultStatus.[Error]

@@ -540,7 +540,7 @@ Public Class PaymentPoolCostMode
             Case ISystemArguments.ClientTypeIndex.UIWebService, ISystemArguments.ClientTypeIndex.UIWinForm
                 Dim saveResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, saveResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                     saveResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     saveResult.Result = IMethodResult.MethodResultStatus.Fail

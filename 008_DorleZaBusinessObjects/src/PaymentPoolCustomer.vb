@@ -625,7 +625,7 @@ Public Class PaymentPoolCustomer
 				Dim methodResult As IMethodResult = New MethodResult
 				If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, methodResult.ErrorMessage) Then
 					If broadCastEvents Then
-						Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+						Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 					End If
 					methodResult.Result = IMethodResult.MethodResultStatus.Success
 				Else

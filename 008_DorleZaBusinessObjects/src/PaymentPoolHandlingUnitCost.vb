@@ -932,7 +932,7 @@ Public Class PaymentPoolHandlingUnitCost
         Case ISystemArguments.ClientTypeIndex.WebService, ISystemArguments.ClientTypeIndex.WcfService
           result = New MethodResult()
           If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-            If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+            If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
             result.Result = IMethodResult.MethodResultStatus.Success
           Else
             result.Result = IMethodResult.MethodResultStatus.DataProviderFailure

@@ -766,7 +766,7 @@ Public Class PaymentPoolOperationalCost
             Case ISystemArguments.ClientTypeIndex.rAppWinForms, ISystemArguments.ClientTypeIndex.rAppWebAPI
                 Dim result As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.zalbeRexDelete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.zalbeRexDelete, value)
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     result.Result = IMethodResult.MethodResultStatus.SaveUnsuccessful

@@ -886,7 +886,7 @@ Partial Public Class PaymentPoolSundryCostType
                 Dim providerResult As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                     End If
                     providerResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else

@@ -840,7 +840,7 @@ Public Class PaymentPoolSupplier
                     returnValue = New MethodResult
 
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, [value], [ignoreWarnings], EnforceDelete, returnValue.errorMessage) Then
-                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         returnValue.Result = IMethodResult.MethodResultStatus.Success
                     Else
                         returnValue.Result = IMethodResult.MethodResultStatus.ErrorClientServerCommunicationError

@@ -1074,7 +1074,7 @@ Public Class PaymentPoolSupplierCostLine
             Case ISystemArguments.ClientTypeIndex.WCFClient, ISystemArguments.ClientTypeIndex.MySqlClient
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(DirectCast(Me, IDataObject), value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     result.Result = IMethodResult.MethodResultStatus.Abort

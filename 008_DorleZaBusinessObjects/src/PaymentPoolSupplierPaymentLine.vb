@@ -1154,7 +1154,7 @@ Public Class PaymentPoolSupplierPaymentLine
                     result = New MethodResult()
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         End If
                         result.Result = IMethodResult.MethodResultStatus.Success
                     Else

@@ -938,7 +938,7 @@ Public Property PaymentRunNumber() As String
                    Dim methodResult As New MethodResult
                    If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
                        If broadCastEvents Then
-                           Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                           Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                        End If
                        methodResult.Result = IMethodResult.MethodResultStatus.Successful
                    Else

@@ -891,7 +891,7 @@ Public Class PaymentRunInternalSales
             Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteCommitted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteCommitted, value)
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     result.Result = IMethodResult.MethodResultStatus.DatabaseError

@@ -741,7 +741,7 @@ Public Class PaymentRunProductGroupDetails
                     result = New MethodResult()
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.rsDelete, ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.rsDelete, value)
                         End If
                         result.Result = IMethodResult.MethodResultStatus.Success
                     Else

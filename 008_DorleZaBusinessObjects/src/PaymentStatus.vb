@@ -1082,7 +1082,7 @@ Public Overrides Property ConcurTimeStamp() As Byte()
         ' EnforceDelete is passed through to the provider, and the broadcast happens only on
         ' success.
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, MyBase.EnforceDelete, mrDelete.ErrorMessage) Then
-          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           mrDelete.Result = IMethodResult.MethodResultStatus.Successful
         Else
           mrDelete.Result = IMethodResult.MethodResultStatus.Failed

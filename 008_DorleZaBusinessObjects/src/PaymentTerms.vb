@@ -943,7 +943,7 @@ RadPropertyKey(TABLE_NAME,
                     ' Notify other objects that the value has changed.
                     If broadCastEvents Then
                         ' Notify other objects that this object has been deleted
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     RequestResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else

@@ -694,7 +694,7 @@ Public Class PayrollExportFormat
                 ' deletion below. Only the broadcast is done here.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     providerResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else

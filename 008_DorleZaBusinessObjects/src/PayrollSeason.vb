@@ -624,7 +624,7 @@ Public Class PayrollSeason
       Case ISystemArguments.ClientTypeIndex.WebService, ISystemArguments.ClientTypeIndex.Wcf
         methResult = New MethodResult()
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methResult.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(zalbeRexAction.Delete, ID)
+          If broadCastEvents Then Broadcast(zalbeRexAction.Delete, value)
           methResult.Result = IMethodResult.MethodResultStatus.Success
         Else
           methResult.Result = IMethodResult.MethodResultStatus.RemoteError

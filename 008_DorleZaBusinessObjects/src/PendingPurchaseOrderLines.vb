@@ -896,7 +896,7 @@ Public Class PendingPurchaseOrderLines  ' zalberex(1105)
                 ' FailExceptionRaised with the provider's message.
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, providerResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(zalbeRexAction.DeleteRecord, Me.ID)
+                        Me.Broadcast(zalbeRexAction.DeleteRecord, value)
                     End If
 
                     providerResult.Result = MethodResultStatus.Success

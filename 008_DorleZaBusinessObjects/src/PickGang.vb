@@ -634,7 +634,7 @@ Public Class PickGang
         '  the App Server.
         Dim rslt As IMethodResult = New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, rslt.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           rslt.Result = IMethodResult.MethodResultStatus.Success
         Else
           rslt.Result = IMethodResult.MethodResultStatus.DataError

@@ -625,7 +625,7 @@ Public Class PickRate
       Case ISystemArguments.ClientTypeIndex.ClientLocal, ISystemArguments.ClientTypeIndex.ClientRemote
         Dim method As New MethodResult
         If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, method.ErrorMessage) Then
-          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           method.Result = IMethodResult.MethodResultStatus.Successful
         Else
           method.Result = IMethodResult.MethodResultStatus.ServerError

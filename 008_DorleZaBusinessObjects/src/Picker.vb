@@ -829,7 +829,7 @@ Public Class Picker
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, oResult.ErrorMessage) Then
                     If broadCastEvents Then
                         'Broadcast the change
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     oResult.Result = MethodResultStatus.Successful
                 Else

@@ -1505,7 +1505,7 @@ Imports DorleZa.Utils
                 Dim oMethodResults As IMethodResult = New MethodResult
                 'Pass call to Web Service
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, oMethodResults.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     oMethodResults.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     oMethodResults.Result = IMethodResult.MethodResultStatus.Exception

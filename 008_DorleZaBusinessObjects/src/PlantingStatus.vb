@@ -744,7 +744,7 @@ Public Class PlantingStatus
                 Dim bDeleteOK = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage)
                 If bDeleteOK Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     methodResult.Result = MethodResult.MethodResultStatus.Successful
                 Else

@@ -763,7 +763,7 @@ Public Overrides Property ConcurTimeStamp As Byte()
 
 				Dim result As New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 					result.Result = IMethodResult.MethodResultStatus.Success
 				Else
 					result.Result = IMethodResult.MethodResultStatus.ServerError

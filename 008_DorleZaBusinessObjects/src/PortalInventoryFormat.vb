@@ -670,7 +670,7 @@ Public Class PortalInventoryFormat
                 Dim serverResult As IMethodResult = New MethodResult
                 Dim rawResult As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, serverResult.ErrorMessage)
                 If rawResult Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     serverResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     serverResult.Result = IMethodResult.MethodResultStatus.FatalError

@@ -837,7 +837,7 @@ Public Class Printer
                 result = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleting, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleting, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -652,7 +652,7 @@ Imports Torvovia.Core
                 result = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteItem, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteItem, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else

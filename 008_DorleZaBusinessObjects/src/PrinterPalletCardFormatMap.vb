@@ -796,7 +796,7 @@ Public Class PrinterPalletCardFormatMap
                 ' On remote clients, EnforceDelete travels with the call and the local soft-delete
                 ' check below is skipped.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, response.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.eOnDelete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.eOnDelete, value)
                     response.Result = IMethodResult.MethodResultStatus.Complete
                 Else
                     response.Result = IMethodResult.MethodResultStatus.NoCommunication

@@ -941,7 +941,7 @@ Public Class PrinterType
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
 					' Thin clients delete through DalvaVanProvider. The event is broadcast only
 					' when the provider reports success.
-					If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+					If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 					result.Result = MethodResultStatus.Successful
 				Else
 					result.Result = MethodResultStatus.Failed

@@ -651,7 +651,7 @@ Public Class PrintingAreaCustomDisplayMode
                 r = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, (MyBase.EnforceDelete), r.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     End If
                     r.Result = IMethodResult.MethodResultStatus.Succeed
                 Else

@@ -524,7 +524,7 @@ Imports System.Text
                 Dim result As Torvovia.Interfaces.IMethodResult = New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.TypeDelete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.TypeDelete, value)
                     End If
                     result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful
                 Else

@@ -618,7 +618,7 @@ Public Class PrintingAreaDisplayMode
                 res = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, res.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     res.Result = IMethodResult.MethodResultStatus.Successful
                 Else

@@ -674,7 +674,7 @@ Public Class PrintingStation
         methodResult = New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) = True Then
           'Record successfully saved, execute any alerts
-          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           methodResult.Result = IMethodResult.MethodResultStatus.OK
         Else
           methodResult.Result = IMethodResult.MethodResultStatus.Failed

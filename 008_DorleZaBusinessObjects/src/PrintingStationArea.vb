@@ -1028,7 +1028,7 @@ Public Class PrintingStationArea
             opResult = New MethodResult()
             If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, Me.EnforceDelete, opResult.ErrorMessage) Then
                 If broadCastEvents Then
-                    Broadcast(IObjectEvents.zalbeRexAction.delete, Me.ID)
+                    Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                 End If
                 opResult.Result = MethodResultStatus.Successful
             Else

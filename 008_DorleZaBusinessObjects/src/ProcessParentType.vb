@@ -569,7 +569,7 @@ Public Class ProcessParentType
                 With New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         End If
                         .Result = IMethodResult.MethodResultStatus.Successful
                     Else

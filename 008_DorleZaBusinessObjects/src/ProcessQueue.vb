@@ -983,7 +983,7 @@ Imports Torvovia.Interfaces
                 result = New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else

@@ -555,7 +555,7 @@ Partial Public Class ProcessStatus
         Dim result2 As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mResult.ErrorMessage)
         If result2 = True Then
           If broadCastEvents Then
-            Broadcast(IObjectEvents.zalbeRexAction.rDelete, Me.ID)
+            Broadcast(IObjectEvents.zalbeRexAction.rDelete, value)
           End If
           mResult.Result = IMethodResult.MethodResultStatus.Successful
         Else

@@ -742,7 +742,7 @@ Public Class ProcessType
             Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WebService
                 Dim webResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, webResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.rDelete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.rDelete, value)
                     webResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     webResult.Result = IMethodResult.MethodResultStatus.Failed

@@ -424,7 +424,7 @@ Partial Public Class Product
             Case ISystemArguments.ClientTypeIndex.WebServer, ISystemArguments.ClientTypeIndex.WindowsService
                 Dim myResult As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.del, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.del, value)
                     myResult.Result = IMethodResult.MethodResultStatus.OK
                 Else
                     myResult.Result = IMethodResult.MethodResultStatus.database

@@ -648,7 +648,7 @@ End Function
            Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WCF, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WebApi
                methodResult = New Torvovia.Core.MethodResult
                If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
-                   If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                   If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                    methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK
                Else
                    methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.DataError

@@ -517,7 +517,7 @@ Public Class ProductCodeAttribute
                 ' flag as a local one.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, rvo.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.rsDelete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.rsDelete, value)
                     End If
                     rvo.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -962,7 +962,7 @@ Public Class ProductCodeAttributeType
 
 												If broadCastEvents Then
 
-														Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+														Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 
 												End If
 

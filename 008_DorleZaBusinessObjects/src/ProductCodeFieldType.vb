@@ -907,7 +907,7 @@ Public Class ProductCodeFieldType
                 Dim resultMsg As New MethodResult
                 Dim rc As Boolean = (mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, Torvovia.Interfaces.IDataObject), value, ignoreWarnings, EnforceDelete, resultMsg.ErrorMessage))
                 If rc Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.softDELETE, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.softDELETE, value)
                     resultMsg.Result = IMethodResult.MethodResultStatus.Pass
                 Else
                     resultMsg.Result = IMethodResult.MethodResultStatus.[Error]

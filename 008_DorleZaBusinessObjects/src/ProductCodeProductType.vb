@@ -560,7 +560,7 @@ Public Class ProductCodeProductType
 				result = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) = True Then
 					If broadCastEvents = True Then
-                           Broadcast(IObjectEvents.zalbeRexAction.DELETE, Me.ID)
+                           Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                        End If
 					result.Result = IMethodResult.MethodResultStatus.Successful
 				Else

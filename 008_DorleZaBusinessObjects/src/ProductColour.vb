@@ -789,7 +789,7 @@ Public Class ProductColour
                 Dim methodResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete,
                     methodResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     methodResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     methodResult.Result = IMethodResult.MethodResultStatus.Exception

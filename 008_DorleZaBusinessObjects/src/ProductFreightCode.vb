@@ -466,7 +466,7 @@ Public Overrides Sub Clone()
         Case ISystemArguments.ClientTypeIndex.WCF_CLIENT, ISystemArguments.ClientTypeIndex.ASMX_CLIENT
           Dim deleteResult As New MethodResult
           If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, deleteResult.ErrorMessage) Then
-            If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.delete, Me.ID)
+            If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.delete, value)
             deleteResult.Result = IMethodResult.MethodResultStatus.Successful
           Else
             deleteResult.Result = IMethodResult.MethodResultStatus.ErrorDuringProcessing

@@ -644,7 +644,7 @@ Public Class ProductGeneration
                     Dim result As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage)
                     If result Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.eventRecordDeleted, ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.eventRecordDeleted, value)
                         End If
                         .Result = IMethodResult.MethodResultStatus.Pass
                     Else

@@ -668,7 +668,7 @@ Imports DorleZa.Interfaces
         Case ISystemArguments.ClientTypeIndex.Local, ISystemArguments.ClientTypeIndex.Application
             Dim mr As IMethodResult = New MethodResult
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
-                If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                 mr.Result = IMethodResult.MethodResultStatus.Success
             Else
                 mr.Result = IMethodResult.MethodResultStatus.SavingError

@@ -1347,7 +1347,7 @@ Public Class ProductIssue
                     If broadCastEvents Then
                         ' In this branch the broadcast carries this object's ID, which need
                         ' not equal value. The local branch below broadcasts value.
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -834,7 +834,7 @@ Public Class ProductIssueLine
                 Case ISystemArguments.ClientTypeIndex.Winforms, ISystemArguments.ClientTypeIndex.ASPNET
                     DeleteResult = New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, DeleteResult.ErrorMessage) Then
-                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                         DeleteResult.Result = IMethodResult.MethodResultStatus.Successful
                     Else
                         DeleteResult.Result = IMethodResult.MethodResultStatus.ErrorSavingRecord

@@ -1093,7 +1093,7 @@ Imports System.Runtime.Serialization
                 Dim mrServerAction As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, Me.EnforceDelete, mrServerAction.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
 
                     mrServerAction.Result = IMethodResult.MethodResultStatus.Successful

@@ -774,7 +774,7 @@ Imports System.Runtime.Serialization
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResultX.ErrorMessage) Then
 
           ' Broadcast object deleted event 
-          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 
           ' Successful - record deleted
           methodResultX.Result = MethodResult.MethodResultStatus.Pass

@@ -869,7 +869,7 @@ Public Class ProductOwner
                 ' EnforceDelete is passed through so the middle tier applies the same override
                 ' as the local path.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, middleTierResult.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     middleTierResult.Result = IMethodResult.MethodResultStatus.Ok
                 Else
                     middleTierResult.Result = IMethodResult.MethodResultStatus.Failed

@@ -860,7 +860,7 @@ Public Class ProductPricingDate
                 ' from here.
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, rtnResult.ErrorMessage) = True Then
                     If broadCastEvents = True Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     rtnResult.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -1340,7 +1340,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                     ' enforced-delete setting.
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         End If
 
                         .Result = IMethodResult.MethodResultStatus.Success

@@ -624,7 +624,7 @@ Public Class ProductStatus : Inherits BaseBusinessClass
                 Dim res As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, res.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, value)
                     End If
                     res.Result = IMethodResult.MethodResultStatus.Ok
                 Else

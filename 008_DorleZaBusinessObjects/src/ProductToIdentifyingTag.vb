@@ -632,7 +632,7 @@ Public Class ProductToIdentifyingTag
         Dim providerResult As IMethodResult = New MethodResult()
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
           If broadCastEvents Then
-            Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+            Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           End If
           providerResult.Result = IMethodResult.MethodResultStatus.Successful
         Else

@@ -869,7 +869,7 @@ Public Class ProductToOrderProduct
        ' Client installations delegate the delete, passing EnforceDelete so the remote side
        ' follows the same rule.
        If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) = True Then
-         If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+         If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
          mr.Result = IMethodResult.MethodResultStatus.OK
        Else
          mr.Result = IMethodResult.MethodResultStatus.Abort

@@ -834,7 +834,7 @@ Public Class ProductToPalletType
             Case ISystemArguments.ClientTypeIndex.Client, ISystemArguments.ClientTypeIndex.Web
                 result = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     result.Result = IMethodResult.MethodResultStatus.ProviderFailed

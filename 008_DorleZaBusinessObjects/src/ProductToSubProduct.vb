@@ -756,7 +756,7 @@ Public Class ProductToSubProduct
             Case ISystemArguments.ClientTypeIndex.ClientThin, ISystemArguments.ClientTypeIndex.ClientRDA
                 Dim providerResult As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     providerResult.Result = IMethodResult.MethodResultStatus.Ok
                 Else
                     providerResult.Result = IMethodResult.MethodResultStatus.SoftFail

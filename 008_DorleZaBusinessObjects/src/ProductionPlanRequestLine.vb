@@ -1202,7 +1202,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
       ' The Service path passes EnforceDelete through to the provider and broadcasts ID, while
       ' the local path broadcasts the value that was passed in.
       If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, enforceDelete, saveResult.ErrorMessage) Then
-        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
         saveResult.Result = IMethodResult.MethodResultStatus.Success
       Else
         saveResult.Result = IMethodResult.MethodResultStatus.Error

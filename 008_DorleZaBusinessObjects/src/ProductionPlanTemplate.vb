@@ -997,7 +997,7 @@ Partial Public Class ProductionPlanTemplate
                 WCFResult = New Torvovia.Core.MethodResult
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, WCFResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     WCFResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     WCFResult.Result = IMethodResult.MethodResultStatus.ServiceOffline

@@ -679,7 +679,7 @@ Public Class ProductionPlanTemplateLine : Inherits BaseBusinessClass
                 methodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, methodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     methodResult.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -852,7 +852,7 @@ Public Class ProductionPlanTemplateToGrader
                 Dim tm As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, tm.ErrorMessage) Then
                     If broadCastEvents = True Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     tm.Result = IMethodResult.MethodResultStatus.OK
                 Else

@@ -610,7 +610,7 @@ Public Class ProductionPlanToGrader
                         If broadCastEvents Then
                             ' This path broadcasts Me.ID, the id held by this instance, which
                             ' is not necessarily value.
-                            Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.DELETE, Me.ID)
+                            Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.DELETE, value)
                         End If
                         result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                     Else

@@ -473,7 +473,7 @@ Public Class ProductionPlanToOrderLine
                 callResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, callResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.DELETE, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                     End If
                     callResult.Result = IMethodResult.MethodResultStatus.OK
                 Else

@@ -831,7 +831,7 @@ Public Overrides Property ConcurTimeStamp() As Byte()
             Case ISystemArguments.ClientTypeIndex.BrowserServer, ISystemArguments.ClientTypeIndex.PDA
                 Dim mrResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mrResult.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.AfterDelete, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.AfterDelete, value)
                     mrResult.Result = IMethodResult.MethodResultStatus.SuccessWithResult
                 Else
                     mrResult.Result = IMethodResult.MethodResultStatus.FailedDueToFailureOfADependentProcess

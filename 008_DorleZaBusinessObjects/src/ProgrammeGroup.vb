@@ -729,7 +729,7 @@ Public Class ProgrammeGroup
                 outcome = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, outcome.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.delete, ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                     End If
                     outcome.Result = IMethodResult.MethodResultStatus.Successful
                 Else

@@ -677,7 +677,7 @@ Partial	 Public Class Promotion
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
                     ' On remote clients the provider receives ignoreWarnings and EnforceDelete and
                     ' carries out the whole delete.
-                    If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Removed, ID)
+                    If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Removed, value)
                     methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
                     methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Failure_Saving

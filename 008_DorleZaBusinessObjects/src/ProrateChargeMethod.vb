@@ -769,7 +769,7 @@ Public Class ProrateChargeMethod
             Case ISystemArguments.ClientTypeIndex.ThickClient, ISystemArguments.ClientTypeIndex.ThinClient
                 Dim methodResult2 As MethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult2.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     methodResult2.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     methodResult2.Result = IMethodResult.MethodResultStatus.NotImplemented

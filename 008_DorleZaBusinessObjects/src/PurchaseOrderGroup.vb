@@ -761,7 +761,7 @@ Public Class PurchaseOrderGroup
       Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WebService
         memMethodResult = New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, memMethodResult.ErrorMessage) = True Then
-          If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.DeleteData, ID)
+          If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.DeleteData, value)
           memMethodResult.Result = IMethodResult.MethodResultStatus.Passed
         Else
           memMethodResult.Result = IMethodResult.MethodResultStatus.Failed

@@ -812,7 +812,7 @@ Public Class PurchaseOrderImportFile
                 Dim retResult = New MethodResult
                 With retResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, .ErrorMessage) Then
-                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         retResult.Result = MethodResultStatus.Success
                     Else
                         retResult.Result = MethodResultStatus.ServiceFailure

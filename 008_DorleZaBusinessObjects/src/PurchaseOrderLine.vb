@@ -1092,7 +1092,7 @@ Public Class PurchaseOrderLine
 				result = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, result.ErrorMessage) = True Then
 					' SUCCESS
-					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, ID)
+					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
 					result.Result = IMethodResult.MethodResultStatus.OK
 				Else
 					result.Result = IMethodResult.MethodResultStatus.Failure

@@ -807,7 +807,7 @@ Public Class PurchaseOrderPalletSummary
         ' ignoreWarnings.
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, newresult.ErrorMessage) = True Then
           If broadCastEvents = True Then
-            Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+            Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           End If
           newresult.Result = IMethodResult.MethodResultStatus.Success
         Else

@@ -734,7 +734,7 @@ Public Class PurchaseOrderPaymentGroup
                 Dim funcResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, funcResult.ErrorMessage) = True Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     funcResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else

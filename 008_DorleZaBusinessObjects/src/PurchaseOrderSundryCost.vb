@@ -942,7 +942,7 @@ Public Class PurchaseOrderSundryCost
                     actionResult = New Core.MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, actionResult.ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         End If
                         actionResult.Result = IMethodResult.MethodResultStatus.Success
                     Else

@@ -647,7 +647,7 @@ Public Class PurchaseOrderSundryCostProduct
                 Dim result As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -777,7 +777,7 @@ Public Class ReasonForLoss
             Case ISystemArguments.ClientTypeIndex.XmlWebService, ISystemArguments.ClientTypeIndex.TCPClient
                 myMRet = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myMRet.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(zalbeRexAction.Delete, value)
                     myMRet.Result = MethodResultStatus.Successful
                 Else
                     myMRet.Result = MethodResultStatus.SystemError

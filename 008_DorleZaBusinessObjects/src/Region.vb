@@ -793,7 +793,7 @@ Public Class Region
 				Case ISystemArguments.ClientTypeIndex.ServerBusObj, ISystemArguments.ClientTypeIndex.WebServiceBusObj
 					Dim s As IMethodResult = New MethodResult
 					If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, s.ErrorMessage) Then
-						If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.DELETED, Me.ID)
+						If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.DELETED, value)
 						s.Result = IMethodResult.MethodResultStatus.Success
 					Else
 						s.Result = IMethodResult.MethodResultStatus.ServerFailed

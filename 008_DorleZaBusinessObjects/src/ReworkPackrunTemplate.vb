@@ -676,7 +676,7 @@ Public Class ReworkPackrunTemplate
             Case ISystemArguments.ClientTypeIndex.WinApplication, ISystemArguments.ClientTypeIndex.WebService
                 Dim result2 As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result2.ErrorMessage) Then   'mark as deleted but don't actually remove from database
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, value)
                     result2.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     result2.Result = IMethodResult.MethodResultStatus.FatalException

@@ -662,7 +662,7 @@ Public Class ReworkPackrunTemplateHandlingUnit
                 Dim finalResult As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, finalResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     finalResult.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -988,7 +988,7 @@ Public Class ReworkPackrunTemplateVariety
                 Dim meth As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, meth.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     meth.Result = IMethodResult.MethodResultStatus.Ok
                 Else

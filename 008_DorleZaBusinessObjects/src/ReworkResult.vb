@@ -670,7 +670,7 @@ Public Class ReworkResult : Inherits BaseBusinessClass
                 Dim methResult As IMethodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     methResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else

@@ -882,7 +882,7 @@ Public Class ReworkRun
             Case ISystemArguments.ClientTypeIndex.is360Client, ISystemArguments.ClientTypeIndex.isWRClient
                 cr = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, cr.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     cr.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     cr.Result = IMethodResult.MethodResultStatus.SystemError

@@ -774,7 +774,7 @@ Public Class ReworkRunLabourUnits
 
                 deleteResult = New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, deleteResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     deleteResult.Result = IMethodResult.MethodResultStatus.OK
                 Else
                     deleteResult.Result = IMethodResult.MethodResultStatus.Fatal

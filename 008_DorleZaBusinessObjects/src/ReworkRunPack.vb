@@ -903,7 +903,7 @@ Public Class ReworkRunPack
                objError = New MethodResult()
 			If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, objError.ErrorMessage) Then
 				If broadCastEvents Then
-					Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+					Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, value)
 				End If
 				objError.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
 			Else

@@ -793,7 +793,7 @@ Public Class ReworkRunReportFormat : Inherits BaseBusinessClass
             Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WindowsClient, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.RestFullClient
                 mr = New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, Me.EnforceDelete, mr.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.delete, ID)
+                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.delete, value)
                     mr.Result = IMethodResult.MethodResultStatus.Passed
                 Else
                     mr.Result = IMethodResult.MethodResultStatus.ServiceFailed

@@ -755,7 +755,7 @@ Public Class SalesBoardLayout
                 Dim methodResult As Torvovia.Interfaces.IMethodResult = New Torvovia.Core.MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, methodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.eDelete, ID)
+                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.eDelete, value)
                     End If
                     methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.eOK
                 Else

@@ -789,7 +789,7 @@ Public Class SalesInvoice
                 Case ISystemArguments.ClientTypeIndex.Client, ISystemArguments.ClientTypeIndex.Combined
                     Dim rtnM As New MethodResult()
                     If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, MyBase.EnforceDelete, rtnM.ErrorMessage) Then
-                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         rtnM.Result = IMethodResult.MethodResultStatus.Success
                     Else
                         rtnM.Result = IMethodResult.MethodResultStatus.Failure

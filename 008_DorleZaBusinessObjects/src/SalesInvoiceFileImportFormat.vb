@@ -540,7 +540,7 @@ Public Class SalesInvoiceFileImportFormat
                  , ISystemArguments.ClientTypeIndex.Local
                 Dim localResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, localResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.DeleteRecord, ID)
+                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     localResult.Result = MethodResultStatus.Success
                 Else
                     localResult.Result = MethodResultStatus.Unexpected

@@ -874,7 +874,7 @@ Public Class SalesInvoiceFileLine
                 Dim providerResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     providerResult.Result = IMethodResult.MethodResultStatus.Success
                     Result = providerResult

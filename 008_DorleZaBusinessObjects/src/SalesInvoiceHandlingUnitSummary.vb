@@ -868,7 +868,7 @@ Imports Torvovia.Interfaces
                 Dim oMethod As New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, oMethod.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     oMethod.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK
                 Else

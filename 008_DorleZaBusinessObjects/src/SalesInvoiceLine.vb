@@ -827,7 +827,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
 		Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.TabletPC
 			datastr = New MethodResult
 			If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, datastr.ErrorMessage) Then
-				If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Removed, Me.ID)
+				If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Removed, value)
 				datastr.Result = IMethodResult.MethodResultStatus.EditOK
 			Else
 				datastr.Result = IMethodResult.MethodResultStatus.UserFeedBack

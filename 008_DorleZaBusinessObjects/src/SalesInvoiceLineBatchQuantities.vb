@@ -790,7 +790,7 @@ Public Class SalesInvoiceLineBatchQuantities
                 Dim mResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, mResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     mResult.Result = IMethodResult.MethodResultStatus.Success
                 Else

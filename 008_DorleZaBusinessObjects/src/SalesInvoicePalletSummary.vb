@@ -745,7 +745,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                 Dim deleteResults As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, deleteResults.ErrorMessage) = True Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.deleted, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.deleted, value)
                     End If
                     deleteResults.Result = IMethodResult.MethodResultStatus.Succeeded
                 Else

@@ -934,7 +934,7 @@ Public Class SalesModifier
             Case ISystemArguments.ClientTypeIndex.ClientServer, ISystemArguments.ClientTypeIndex.Terminal
                 result = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.deleting, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.deleting, value)
                     result.Result = MethodResultStatus.Successful
                     Return result
                 End If

@@ -613,7 +613,7 @@ Public Class ScaleRebateRates
             Case ISystemArguments.ClientTypeIndex.Soap, ISystemArguments.ClientTypeIndex.RadSoap
                 Dim soapResult As IMethodResult = New MethodResult
                 If (mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, soapResult.ErrorMessage)) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     soapResult.Result = IMethodResult.MethodResultStatus.OK
                 Else
                     soapResult.Result = IMethodResult.MethodResultStatus.Failed

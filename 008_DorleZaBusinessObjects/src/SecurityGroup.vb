@@ -1069,7 +1069,7 @@ Public Class SecurityGroup
                 ' and broadcast only when it reports success.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteStatus, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteStatus, value)
                     End If
                     mr.Result = MethodResultStatus.Successful
                 Else

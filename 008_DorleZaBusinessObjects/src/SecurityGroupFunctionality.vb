@@ -920,7 +920,7 @@ Public Class SecurityGroupFunctionality
                 methodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.saDelete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.saDelete, value)
                     End If
                     methodResult.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -746,7 +746,7 @@ Partial Public Class SecurityGroupFunctionalityObject
                 Dim method As New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, method.ErrorMessage) = True Then
                     If broadCastEvents = True Then
-                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     method.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Ok
                 Else

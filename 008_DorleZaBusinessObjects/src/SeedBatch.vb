@@ -1281,7 +1281,7 @@ Public Class SeedBatch
 
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myResult.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     myResult.Result = IMethodResult.MethodResultStatus.Complete
                 Else
                     myResult.Result = IMethodResult.MethodResultStatus.Error

@@ -865,7 +865,7 @@ Public Class SeedBatchToPicker
                     myResult = New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, myResult.ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, Me.ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                         End If
                         myResult.Result = IMethodResult.MethodResultStatus.SuccessWithResults
                     Else

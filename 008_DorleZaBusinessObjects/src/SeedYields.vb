@@ -774,7 +774,7 @@ Public Class SeedYields
 				Dim wsResult As New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, wsResult.ErrorMessage) Then
 					If broadCastEvents Then
-						Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+						Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 					End If
 					wsResult.Result = IMethodResult.MethodResultStatus.Success
 				Else

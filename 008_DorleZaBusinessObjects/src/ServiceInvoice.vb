@@ -1379,7 +1379,7 @@ Public Class ServiceInvoice
 				results = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, results.ErrorMessage) Then
 					If broadCastEvents Then
-						Broadcast(IObjectEvents.zalbeRexAction.Remove, ID)
+						Broadcast(IObjectEvents.zalbeRexAction.Remove, value)
 					End If
 					results.Result = IMethodResult.MethodResultStatus.Success
 				Else

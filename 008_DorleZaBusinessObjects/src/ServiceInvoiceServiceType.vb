@@ -948,7 +948,7 @@ Imports System.Runtime.Serialization
             '------------------------------------------------------
             Dim clientResult As New MethodResult
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, clientResult.ErrorMessage) Then
-                If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, Me.ID)
+                If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, value)
                 clientResult.Result = IMethodResult.MethodResultStatus.Complete
             Else
                 clientResult.Result = IMethodResult.MethodResultStatus.BusinessError   'use default message

@@ -892,7 +892,7 @@ End If
             ' soft-delete check below.
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, dal.ErrorMessage) Then
                 If broadCastEvents Then
-                    Broadcast(zalbeRexAction.RecordDeleted, ID)
+                    Broadcast(zalbeRexAction.RecordDeleted, value)
                 End If
                 dal.Result = MethodResultStatus.Success
             Else

@@ -718,7 +718,7 @@ Public Class ServiceInvoiceServiceTypePoorQualityLine
                 Dim methodResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, methodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, value)
                     End If
                     methodResult.Result = IMethodResult.MethodResultStatus.Complete
                 Else

@@ -638,7 +638,7 @@ Public Class ServiceInvoiceStatus
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, Torvovia.Interfaces.IDataObject), value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Destroy, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Destroy, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -972,7 +972,7 @@ Imports System.Data.SqlClient
                 Method_Result = New MethodResult
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, Method_Result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(zalbeRexAction.Deleted, ID)
+                    If broadCastEvents Then Broadcast(zalbeRexAction.Deleted, value)
                     Method_Result.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     Method_Result.Result = IMethodResult.MethodResultStatus.FailedDataProvider

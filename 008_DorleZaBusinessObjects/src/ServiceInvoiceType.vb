@@ -951,7 +951,7 @@ Public Class ServiceInvoiceType
                 Dim result As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myReturnResult.ErrorMessage)
 
                 If result Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.zalbeRexDelete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.zalbeRexDelete, value)
                     myReturnResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     myReturnResult.Result = IMethodResult.MethodResultStatus.Failure_NOT_CAUGHT_BY_PROVIDER

@@ -719,7 +719,7 @@ Partial Public Class ShipmentType
             Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WebServices
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(DirectCast(Me, IDataObject), value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.raDelete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.raDelete, value)
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     result.Result = IMethodResult.MethodResultStatus.BrokenBusinessRule

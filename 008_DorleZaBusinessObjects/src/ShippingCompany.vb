@@ -967,7 +967,7 @@ Public Class ShippingCompany
                 Dim iRowsAffected = Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mr.ErrorMessage)
                 If iRowsAffected Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     mr.Result = IMethodResult.MethodResultStatus.Success
 

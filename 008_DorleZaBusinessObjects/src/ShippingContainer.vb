@@ -860,7 +860,7 @@ Public Class ShippingContainer
                 If mSysArgs.DalvaVanProvider.DeleteRecord(
                     CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) _
                     Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     providerResult.Result = (IMethodResult.MethodResultStatus.Success)
                 Else
                     providerResult.Result = (IMethodResult.MethodResultStatus.ProviderFailure)

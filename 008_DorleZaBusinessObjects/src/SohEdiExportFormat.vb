@@ -870,7 +870,7 @@ Public Class SohEdiExportFormat
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
                     'everything went ok
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                     End If
 
                     methodResult.Result = IMethodResult.MethodResultStatus.Good

@@ -740,7 +740,7 @@ Partial Public Class StorageType
         ' Web clients forward the delete together with the EnforceDelete flag. The local checks
         ' below do not run for them.
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rtnResult.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, ID)
+          If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
           rtnResult.Result = IMethodResult.MethodResultStatus.Success
         Else
           rtnResult.Result = IMethodResult.MethodResultStatus.Fail

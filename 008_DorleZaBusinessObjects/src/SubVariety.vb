@@ -771,7 +771,7 @@ Public Class SubVariety
                 Dim webResult As IMethodResult = New MethodResult
                 With webResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
-                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         .Result = IMethodResult.MethodResultStatus.Successful
                     Else
                         .Result = IMethodResult.MethodResultStatus.DataFormatError

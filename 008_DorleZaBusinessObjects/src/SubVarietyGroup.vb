@@ -661,7 +661,7 @@ Public Class SubVarietyGroup
                 ' Delete the record on the server
                 Dim methResult As New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, methResult.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.deleted, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.deleted, value)
                     methResult.Result = IMethodResult.MethodResultStatus.success
                 Else
                     methResult.Result = IMethodResult.MethodResultStatus.failure

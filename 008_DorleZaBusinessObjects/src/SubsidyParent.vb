@@ -1070,7 +1070,7 @@ Imports Torvovia.Interfaces
                 Dim providerResult As IMethodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.DeleteItem, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.DeleteItem, value)
                     End If
                     providerResult.Result = IMethodResult.MethodResultStatus.Success
                 Else

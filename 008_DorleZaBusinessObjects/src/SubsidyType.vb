@@ -659,7 +659,7 @@ Public Class SubsidyType
         ' local path.
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
           If broadCastEvents Then
-            Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+            Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           End If
           result.Result = IMethodResult.MethodResultStatus.Success
         Else

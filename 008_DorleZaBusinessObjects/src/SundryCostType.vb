@@ -1245,7 +1245,7 @@ Public Class SundryCostType
             Case ISystemArguments.ClientTypeIndex.Legacy, ISystemArguments.ClientTypeIndex.Uses_Auth_Provider
                 Dim legacyResult As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, legacyResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     legacyResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     legacyResult.Result = IMethodResult.MethodResultStatus.Failed

@@ -760,7 +760,7 @@ Public Class SundryCostTypeGrade
 
         Dim mthdResults As New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, mthdResults.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction._DELETED, Me.ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction._DELETED, value)
           mthdResults.Result = IMethodResult.MethodResultStatus.Success
         Else
           mthdResults.Result = IMethodResult.MethodResultStatus.Fail

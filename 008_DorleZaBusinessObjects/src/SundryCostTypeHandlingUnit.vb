@@ -787,7 +787,7 @@ Public Class SundryCostTypeHandlingUnit
 
                 Dim methodResult As New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     methodResult.Result = IMethodResult.MethodResultStatus.OK
                 Else
                     methodResult.Result = IMethodResult.MethodResultStatus.Failed

@@ -446,7 +446,7 @@ Partial Public Class Supplier
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, res.ErrorMessage) Then
                     If broadCastEvents Then
                         'Inform other users that an update has occured
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     res.Result = IMethodResult.MethodResultStatus.Success
                 Else

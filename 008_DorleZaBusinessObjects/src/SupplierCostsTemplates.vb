@@ -773,7 +773,7 @@ Public Class SupplierCostsTemplates : Inherits BaseBusinessClass
 
                 If (mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, t.ErrorMessage)) Then
 
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 
 
                     t.Result = IMethodResult.MethodResultStatus.Successful

@@ -1298,7 +1298,7 @@ Public Class SupplierModule
 			Dim result As New MethodResult
 			If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
 				If broadCastEvents Then
-					Broadcast(IObjectEvents.zalbeRexAction.zalbeRexActionDelete, ID)
+					Broadcast(IObjectEvents.zalbeRexAction.zalbeRexActionDelete, value)
 				End If
 				result.Result = IMethodResult.MethodResultStatus.Pass
 			Else

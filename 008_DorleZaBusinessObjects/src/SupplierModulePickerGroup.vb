@@ -706,7 +706,7 @@ Public Class SupplierModulePickerGroup
             Case ISystemArguments.ClientTypeIndex.ASPDotNetNonServer, ISystemArguments.ClientTypeIndex.WebApplication
                 Dim mResult As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     mResult.Result = MethodResultStatus.Successful
                 Else
                     mResult.Result = MethodResultStatus.FailWithException

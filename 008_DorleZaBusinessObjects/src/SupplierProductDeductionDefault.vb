@@ -669,7 +669,7 @@ Public Class SupplierProductDeductionDefault
 				Case ISystemArguments.ClientTypeIndex.WinForms, ISystemArguments.ClientTypeIndex.Internet
 					result = New MethodResult
 					If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-						If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+						If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 						result.Result = IMethodResult.MethodResultStatus.OK
 					Else
 						result.Result = IMethodResult.MethodResultStatus.UnknownError

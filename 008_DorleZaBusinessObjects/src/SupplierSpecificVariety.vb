@@ -770,7 +770,7 @@ Public Class SupplierSpecificVariety
 
                     mr = New MethodResult
                     If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mr.ErrorMessage) Then
-                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         mr.Result = IMethodResult.MethodResultStatus.Successful
                     Else
                         mr.Result = IMethodResult.MethodResultStatus.Unknown

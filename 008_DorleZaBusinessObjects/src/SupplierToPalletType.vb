@@ -756,7 +756,7 @@ Public Class SupplierToPalletType
                 Dim Result As MethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, Result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                     End If
                     Result.Result = IMethodResult.MethodResultStatus.Success
                 Else

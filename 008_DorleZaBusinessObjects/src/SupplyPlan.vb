@@ -724,7 +724,7 @@ Public ReadOnly Property CreatedDateTime() As DateTime
 
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, bResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 
                     End If
                     bResult.Result = IMethodResult.MethodResultStatus.Success

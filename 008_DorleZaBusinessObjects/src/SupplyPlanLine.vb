@@ -1596,7 +1596,7 @@ Public Class SupplyPlanLine
       Case ISystemArguments.ClientTypeIndex.Dapper, ISystemArguments.ClientTypeIndex.WebClient
         Dim result2 As New MethodResult()
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result2.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           result2.Result = IMethodResult.MethodResultStatus.Success
         Else
           result2.Result = IMethodResult.MethodResultStatus.Failure

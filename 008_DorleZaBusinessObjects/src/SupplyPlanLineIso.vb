@@ -682,7 +682,7 @@ Imports Torvovia.Interfaces
                 Dim dataProviderResult As IMethodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, dataProviderResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.zalbeRexDelete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.zalbeRexDelete, value)
                     End If
                     dataProviderResult.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -927,7 +927,7 @@ Public Class TagType
                 result = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) = True Then
                     If broadCastEvents = True Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else

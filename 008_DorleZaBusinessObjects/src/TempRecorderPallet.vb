@@ -690,7 +690,7 @@ Public Class TempRecorderPallet
                 ' Call the Dataprovider to perform the work
                 Dim myMethodResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, myMethodResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, [ID])
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     myMethodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
                     myMethodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.UserDefinedWarning

@@ -757,7 +757,7 @@ Partial Public Class TemperatureSet
         result = New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) = True Then
 
-          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.objDeleted, ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.objDeleted, value)
           result.Result = IMethodResult.MethodResultStatus.Success
 
         Else

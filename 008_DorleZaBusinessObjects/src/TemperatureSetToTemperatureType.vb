@@ -766,7 +766,7 @@ Inherits BaseBusinessClass
         Dim methodResult = New MethodResult
 
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           methodResult.Result = IMethodResult.MethodResultStatus.Successful
         Else
           methodResult.Result = IMethodResult.MethodResultStatus.DatabaseError

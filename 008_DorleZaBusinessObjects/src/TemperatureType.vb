@@ -656,7 +656,7 @@ Public Class TemperatureType
 				' Call the data provider using remoting
 				Dim result As IMethodResult = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
 					result.Result = IMethodResult.MethodResultStatus.OK
 				Else
 					result.Result = IMethodResult.MethodResultStatus.Failed

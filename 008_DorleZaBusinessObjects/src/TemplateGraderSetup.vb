@@ -978,7 +978,7 @@ Public Class TemplateGraderSetup
                 With sm
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.delete, ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                         End If
                         .Result = IMethodResult.MethodResultStatus.Success
                     Else

@@ -688,7 +688,7 @@ Public Class TemplateGraderSetupToGrader
                 Dim clientValidationResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, clientValidationResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     clientValidationResult.Result = IMethodResult.MethodResultStatus.Success
                 Else

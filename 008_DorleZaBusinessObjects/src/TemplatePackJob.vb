@@ -2007,7 +2007,7 @@ Partial Public Class TemplatePackJob
             Case ISystemArguments.ClientTypeIndex.WebClientLocal, ISystemArguments.ClientTypeIndex.WebClientAzure
                 result = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     result.Result = IMethodResult.MethodResultStatus.FailedNotFound

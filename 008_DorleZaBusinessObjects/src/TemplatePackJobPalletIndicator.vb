@@ -614,7 +614,7 @@ Public Class TemplatePackJobPalletIndicator
                     Dim rResultData = New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rResultData.ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.DeleteAction, Me.ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.DeleteAction, value)
                         End If
                         rResultData.Result = IMethodResult.MethodResultStatus.Success
                     Else

@@ -614,7 +614,7 @@ Imports System.Runtime.Serialization
                 Dim Imr2 As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, Imr2.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.zalbeRexDelete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.zalbeRexDelete, value)
                     End If
                     Imr2.Result = IMethodResult.MethodResultStatus.Success
                 Else

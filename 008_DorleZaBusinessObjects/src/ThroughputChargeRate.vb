@@ -767,7 +767,7 @@ Public Class ThroughputChargeRate
                 Dim providerResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, providerResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.DeleteItem, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.DeleteItem, value)
                     End If
                     providerResult.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -697,7 +697,7 @@ Public Class ThroughputComponent
                                                    Me.EnforceDelete, .ErrorMessage) Then
 
             If broadCastEvents Then
-              Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+              Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
             End If
             .Result = IMethodResult.MethodResultStatus.Successful
 

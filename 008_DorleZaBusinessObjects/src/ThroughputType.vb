@@ -639,7 +639,7 @@ Public Class ThroughputType
             Case ISystemArguments.ClientTypeIndex.Desktop, ISystemArguments.ClientTypeIndex.Web
                 Dim weResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, weResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                     weResult.Result = IMethodResult.MethodResultStatus.SUCCESS
                 Else
                     weResult.Result = IMethodResult.MethodResultStatus.PROCESS_ERROR

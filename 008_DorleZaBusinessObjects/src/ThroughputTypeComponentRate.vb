@@ -1019,7 +1019,7 @@ Partial Public Class ThroughputTypeComponentRate
                 '-----------------------------------------------------------------------------
                 Dim res As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, res.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     res.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     res.Result = IMethodResult.MethodResultStatus.DatabaseError

@@ -894,7 +894,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                     Dim methodResult As New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.OnDeleted, ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.OnDeleted, value)
                         End If
                         methodResult.Result = IMethodResult.MethodResultStatus.Succeeded
                     Else

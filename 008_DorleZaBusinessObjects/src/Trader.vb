@@ -829,7 +829,7 @@ Public Class Trader
       Case ISystemArguments.ClientTypeIndex.Online, ISystemArguments.ClientTypeIndex.WebServicesApi
         deleteResult = New MethodResult()
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, deleteResult.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.D_Delete, ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.D_Delete, value)
           deleteResult.Result = IMethodResult.MethodResultStatus.Success
         Else
           deleteResult.Result = IMethodResult.MethodResultStatus.Failure

@@ -805,7 +805,7 @@ Public Class TransHeader
                 Dim objResult As IMethodResult = New MethodResult()
                 Dim bReturnValue As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, objResult.ErrorMessage)
                 If bReturnValue Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, value)
                     objResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     objResult.Result = IMethodResult.MethodResultStatus.DBConcurrencyError

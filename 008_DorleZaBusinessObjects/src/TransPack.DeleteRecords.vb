@@ -201,7 +201,7 @@ Partial Public Class TransPack
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, res.ErrorMessage) Then
                     ' This path broadcasts ID. The local path below broadcasts the value passed
                     ' in.
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeletedRecord, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeletedRecord, value)
                     res.Result = IMethodResult.MethodResultStatus.Complete
                 Else
                     res.Result = IMethodResult.MethodResultStatus.Error

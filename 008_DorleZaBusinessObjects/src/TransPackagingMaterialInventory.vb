@@ -1345,7 +1345,7 @@ Public Class TransPackagingMaterialInventory
                 Dim resultStatus As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, resultStatus.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     End If
                     resultStatus.Result = IMethodResult.MethodResultStatus.Pass
                 Else

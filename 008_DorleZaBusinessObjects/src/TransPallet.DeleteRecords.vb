@@ -157,7 +157,7 @@ Partial Public Class TransPallet
                     If broadCastEvents = True Then
                         ' This branch broadcasts this object's ID, while the direct branch
                         ' broadcasts the value passed in.
-                        Broadcast(IObjectEvents.zalbeRexAction.rs_Action_Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.rs_Action_Delete, value)
                     End If
                     myMethodResult.Result = MethodResultStatus.Successful
                 Else

@@ -850,7 +850,7 @@ Public Class TransPalletPrintJob
                 retStatus = New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, retStatus.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     End If
                     retStatus.Result = IMethodResult.MethodResultStatus.Success
                 Else

@@ -1147,7 +1147,7 @@ Public Class TruckLoad
             Case Is = ISystemArguments.ClientTypeIndex.WeldeMex, ISystemArguments.ClientTypeIndex.WCF
                 Dim r As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, r.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     r.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     r.Result = IMethodResult.MethodResultStatus.Failed

@@ -1072,7 +1072,7 @@ Public Class TruckLoadPallet
                 Dim result As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.saActionDelete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.saActionDelete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else

@@ -761,7 +761,7 @@ Public Class TruckLoadReportFormat
             Case ISystemArguments.ClientTypeIndex.UseProgrammingInterfaces, ISystemArguments.ClientTypeIndex.Web
                 Dim result As IMethodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                     result.Result = IMethodResult.MethodResultStatus.success
                 Else
                     result.Result = IMethodResult.MethodResultStatus.fail

@@ -916,7 +916,7 @@ Public Class TwoIcCustomerPackagingSupplierAccount
                 Case ISystemArguments.ClientTypeIndex.DalvaVanService, ISystemArguments.ClientTypeIndex.DalvaVanSync
                     result = New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         result.Result = IMethodResult.MethodResultStatus.SuccessOK
                     Else
                         result.Result = IMethodResult.MethodResultStatus.ErrorOccured

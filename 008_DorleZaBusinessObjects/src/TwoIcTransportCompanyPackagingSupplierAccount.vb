@@ -803,7 +803,7 @@ Public Class TwoIcTransportCompanyPackagingSupplierAccount
 
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, deleteMethodResult.ErrorMessage) Then
 
-          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.SoftActionDelete, Me.ID)
+          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.SoftActionDelete, value)
           deleteMethodResult.Result = IMethodResult.MethodResultStatus.OK
 
         Else

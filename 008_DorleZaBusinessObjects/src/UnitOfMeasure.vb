@@ -664,7 +664,7 @@ Public Class UnitOfMeasure
                 Dim providerResult As New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     providerResult.Result = IMethodResult.MethodResultStatus.Ok
                 Else

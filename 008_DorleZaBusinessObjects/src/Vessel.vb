@@ -605,7 +605,7 @@ Public Class Vessel
             Case ISystemArguments.ClientTypeIndex.RadWSC, ISystemArguments.ClientTypeIndex.RadWSCSingleTon
                 Dim returnObject As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, returnObject.ErrorMessage) Then
-                    If BroadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeletedRecord, Me.ID)
+                    If BroadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeletedRecord, value)
                     returnObject.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     returnObject.Result = IMethodResult.MethodResultStatus.Failed

@@ -872,7 +872,7 @@ Public Class VisibleCharacteristic
                 Dim syncActionMethodResult As New Torvovia.Core.MethodResult
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, syncActionMethodResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, value)
                     syncActionMethodResult.Result = IMethodResult.MethodResultStatus.OK
                 Else
                     'V3.07 An error indicates a serious issue that needs further investigation

@@ -738,7 +738,7 @@ Imports Torvovia.Interfaces
 
                 rslt = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rslt.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     rslt.Result = IMethodResult.MethodResultStatus.SUCCESS
                 Else
                     rslt.Result = IMethodResult.MethodResultStatus.FailedToSaveOnServer

@@ -849,7 +849,7 @@ Public Class WriteOffPack
       Case ISystemArguments.ClientTypeIndex.Classic, ISystemArguments.ClientTypeIndex.MTS
         Dim MR As New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, MR.ErrorMessage) Then
-          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           MR.Result = IMethodResult.MethodResultStatus.Success
         Else
           MR.Result = IMethodResult.MethodResultStatus.Exception

@@ -828,7 +828,7 @@ Public Class PaymentPoolVariety
 
                 lngReturn = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, lngReturn.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     lngReturn.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     lngReturn.Result = IMethodResult.MethodResultStatus.DatabaseError

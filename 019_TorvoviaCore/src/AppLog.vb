@@ -942,7 +942,7 @@ Partial Public Class AppLog
       Case ISystemArguments.ClientTypeIndex.Application, ISystemArguments.ClientTypeIndex.ApplicationWebservice
         Dim result As IMethodResult = New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(DirectCast(Me, IDataObject), value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(action, Me.ID)
+          If broadCastEvents Then Broadcast(action, value)
           result.Result = IMethodResult.MethodResultStatus.Success
         Else
           result.Result = IMethodResult.MethodResultStatus.UnexpectedError

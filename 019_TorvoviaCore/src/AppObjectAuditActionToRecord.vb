@@ -553,7 +553,7 @@ Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatu
                 Case ISystemArguments.ClientTypeIndex.WebService, ISystemArguments.ClientTypeIndex.WCF
                     Dim mr As New MethodResult()
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
-                        If broadCastEvents Then Broadcast(rsAction, ID)
+                        If broadCastEvents Then Broadcast(rsAction, value)
                         mr.Result = MethodResultStatus.Success
                     Else
                         mr.Result = MethodResultStatus.CoreError

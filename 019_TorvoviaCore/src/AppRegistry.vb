@@ -730,7 +730,7 @@ Public Class AppRegistry
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(objEventAction, ID)
+                        Broadcast(objEventAction, value)
                     End If
 
                     result.Result = IMethodResult.MethodResultStatus.DeleteOK

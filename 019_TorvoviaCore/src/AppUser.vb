@@ -922,7 +922,7 @@ Partial Public Class AppUser
             Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.REST
                 returnValue = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, returnValue.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(eAuditAction, ID)
+                    If broadCastEvents Then Broadcast(eAuditAction, value)
                     returnValue.Result = MethodResultStatus.Successful
                 Else
                     returnValue.Result = MethodResultStatus.NotSpecified

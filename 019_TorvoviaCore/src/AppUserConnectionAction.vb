@@ -450,7 +450,7 @@ Partial Public Class AppUserConnectionAction
         Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Service
           result = New MethodResult
           If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-            If broadCastEvents Then Broadcast(action, ID)
+            If broadCastEvents Then Broadcast(action, value)
             result.Result = IMethodResult.MethodResultStatus.Success
           Else
             result.Result = IMethodResult.MethodResultStatus.[Error]

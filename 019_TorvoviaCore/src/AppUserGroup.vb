@@ -659,7 +659,7 @@ Partial Public Class AppUserGroup
             Case ISystemArguments.ClientTypeIndex.WebNonDatabase, ISystemArguments.ClientTypeIndex.WinNonDatabase
                 Dim res As New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, res.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(softAction, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(softAction, value)
                     res.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     res.Result = IMethodResult.MethodResultStatus.[Error]

@@ -735,7 +735,7 @@ Partial Public Class AppUserGroupToObjectSecurityGroup
 				Dim mrDEB As New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mrDEB.ErrorMessage) Then
 					If broadCastEvents Then
-						Broadcast(SoftAction, ID)
+						Broadcast(SoftAction, value)
 					End If
 
 					mrDEB.Result = IMethodResult.MethodResultStatus.OK

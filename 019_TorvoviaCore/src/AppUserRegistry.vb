@@ -627,7 +627,7 @@ Partial Public Class AppUserRegistry
                 Dim rv As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rv.ErrorMessage) = True Then
                     If broadCastEvents = True Then
-                        Broadcast(action, ID)
+                        Broadcast(action, value)
                     End If
                     rv.Result = IMethodResult.MethodResultStatus.Good
                 Else

@@ -666,7 +666,7 @@ Partial Public Class AppUserToAppUserGroup
                 Dim mr As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mr.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(soAction, Me.ID)
+                        Me.Broadcast(soAction, value)
                     End If
                     mr.Result = IMethodResult.MethodResultStatus.Complete
                 Else

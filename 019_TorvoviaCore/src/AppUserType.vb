@@ -590,7 +590,7 @@ Imports System.ComponentModel.DataAnnotations
 				Dim myMethodResult As New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, myMethodResult.ErrorMessage) Then
 					If broadCastEvents Then
-						Me.Broadcast(mSoftAction, Me.ID)
+						Me.Broadcast(mSoftAction, value)
 					End If
 					myMethodResult.Result = IMethodResult.MethodResultStatus.Valid
 				Else

@@ -728,7 +728,7 @@ Partial Public Class Audit
 				deleteCheck = New MethodResult()
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, deleteCheck.ErrorMessage) Then
 					If broadCastEvents Then
-						Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+						Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
 					End If
 					deleteCheck.Result = IMethodResult.MethodResultStatus.Success
 				Else

@@ -486,7 +486,7 @@ Private Const LIST_SQL_ORDER_BY As String = " ORDER BY AuditActionName"
                 result = New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(action, Me.ID)
+                        Me.Broadcast(action, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Ok
                 Else

@@ -589,7 +589,7 @@ Public Class ComputerRegistry
                     Dim methResult2 As New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(DirectCast(Me, IDataObject), value, ignoreWarnings, EnforceDelete, methResult2.ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(soAction, ID)
+                            Broadcast(soAction, value)
                         End If
                         methResult2.Result = IMethodResult.MethodResultStatus.OK
                     Else

@@ -532,7 +532,7 @@ Partial Public Class CriteriaMethod
                 res = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, res.ErrorMessage) = True Then
                     If broadCastEvents Then
-                        Broadcast(sa, Me.ID)
+                        Broadcast(sa, value)
                     End If
                     res.Result = IMethodResult.MethodResultStatus.Success
                 Else

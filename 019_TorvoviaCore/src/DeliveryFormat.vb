@@ -830,7 +830,7 @@ Partial Public Class DeliveryFormat
                 ' Remote deletes pass EnforceDelete, so the provider applies the same override
                 ' as the local path.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rMethodResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(zalbeRexAction, ID)
+                    If broadCastEvents Then Broadcast(zalbeRexAction, value)
                     rMethodResult.Result = IMethodResult.MethodResultStatus.DatabaseSuccess
                 Else
                     rMethodResult.Result = IMethodResult.MethodResultStatus.DataProviderIsNotRadHost

@@ -670,7 +670,7 @@ Partial Public Class DeliveryMethod
 				Dim rVal As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage)
 				If rVal Then
 					If broadCastEvents Then
-						Broadcast(rso, ID)
+						Broadcast(rso, value)
 					End If
 					mr.Result = MethodResultStatus.MethodResult_Success
 

@@ -517,7 +517,7 @@ Public Class DeliveryMethodMode
                 Case ISystemArguments.ClientTypeIndex.reFactorWinUI, ISystemArguments.ClientTypeIndex.Wcf
                     oResult = New MethodResult()
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, oResult.ErrorMessage) Then
-                        If broadCastEvents Then Me.Broadcast(eAction, Me.ID)
+                        If broadCastEvents Then Me.Broadcast(eAction, value)
                         oResult.Result = IMethodResult.MethodResultStatus.Success
                     Else
                         oResult.Result = IMethodResult.MethodResultStatus.ServerSideError

@@ -681,7 +681,7 @@ Partial Public Class DeliveryStatus
 				Dim mrSR As IMethodResult = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mrSR.ErrorMessage) Then ' Saved OK
 					If broadCastEvents Then
-						Broadcast(objectEvent, Me.ID)
+						Broadcast(objectEvent, value)
 					End If
 					mrSR.Result = IMethodResult.MethodResultStatus.Successful
 				Else

@@ -979,7 +979,7 @@ Partial Public Class EmailBacklog
                 With manMethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, Me.ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                         End If
                         .Result = IMethodResult.MethodResultStatus.Success
                     Else

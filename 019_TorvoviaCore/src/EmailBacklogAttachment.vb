@@ -633,7 +633,7 @@ Private Const LIST_SQL_ORDER_BY As String = " ORDER BY EmailBacklogId"
             Case ISystemArguments.ClientTypeIndex.ModernWeb, ISystemArguments.ClientTypeIndex.ZalbeRexMVC
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     result.Result = IMethodResult.MethodResultStatus.OK
                 Else
                     result.Result = IMethodResult.MethodResultStatus.DoesNotExist

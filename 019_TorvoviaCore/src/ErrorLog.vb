@@ -691,7 +691,7 @@ Partial Public Class ErrorLog
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, tmpResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(eUserAction, ID)
+                        Broadcast(eUserAction, value)
                     End If
                     tmpResult.Result = IMethodResult.MethodResultStatus.Success
                 Else

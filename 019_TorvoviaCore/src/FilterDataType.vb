@@ -639,7 +639,7 @@ Partial Public Class FilterDataType
                 Dim oResults As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, oResults.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(action, ID)
+                        Broadcast(action, value)
                     End If
                     oResults.Result = IMethodResult.MethodResultStatus.NoError
                 Else

@@ -756,7 +756,7 @@ Partial Public Class FilterOperator
                 ' Client Server and Web Torvovia Core application use the same business objects to delete record
                 dResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, dResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(action, ID)
+                    If broadCastEvents Then Broadcast(action, value)
                     dResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Pass
                 Else
                     dResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.FailedDataValidation

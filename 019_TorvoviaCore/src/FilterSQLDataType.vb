@@ -633,7 +633,7 @@ Partial Public Class FilterSQLDataType
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, .ErrorMessage) Then
               'Data Saved Successfully
               If broadCastEvents Then
-                Broadcast(ObjectEvent, Me.ID)
+                Broadcast(ObjectEvent, value)
               End If
               .Result = IMethodResult.MethodResultStatus.SUCCESS
             Else

@@ -722,7 +722,7 @@ Partial Public Class InstallRequirement
 				' The provider result alone decides success; no local open, check or audit is
 				' done.
 				If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, aMethodResult.ErrorMessage) Then
-					If broadCastEvents Then Me.Broadcast(action, Me.ID)
+					If broadCastEvents Then Me.Broadcast(action, value)
 					aMethodResult.Result = IMethodResult.MethodResultStatus.Success
 				Else
 					aMethodResult.Result = IMethodResult.MethodResultStatus.ProviderError

@@ -475,7 +475,7 @@ Partial Public Class LayoutRegistry
       Case ISystemArguments.ClientTypeIndex.WebClients, ISystemArguments.ClientTypeIndex.RESTfulClient
         Dim mr As IMethodResult = New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mr.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(Action, Me.ID)
+          If broadCastEvents Then Broadcast(Action, value)
           mr.Result = IMethodResult.MethodResultStatus.Success
         Else
           mr.Result = IMethodResult.MethodResultStatus.DataError

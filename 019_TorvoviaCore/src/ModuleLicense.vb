@@ -594,7 +594,7 @@ Public Class ModuleLicense
         Dim result As New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
           If broadCastEvents Then
-            Broadcast(eAction, ID)
+            Broadcast(eAction, value)
           End If
           result.Result = IMethodResult.MethodResultStatus.eOK
         Else

@@ -732,7 +732,7 @@ Partial Public Class ObjectSecurity
             Case ISystemArguments.ClientTypeIndex.App, ISystemArguments.ClientTypeIndex.Service
                 Dim deleteResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, deleteResult.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(rs, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(rs, value)
                     deleteResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     deleteResult.Result = IMethodResult.MethodResultStatus.Error

@@ -540,7 +540,7 @@ Partial Public Class ObjectSecurityGroup
                 Dim methodResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(ev, ID)
+                        Broadcast(ev, value)
                     End If
                     methodResult.Result = IMethodResult.MethodResultStatus.Ok
                 Else

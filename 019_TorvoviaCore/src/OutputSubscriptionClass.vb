@@ -962,7 +962,7 @@ Partial Public Class OutputSubscription
 
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, dltResult.ErrorMessage) Then
 					If broadCastEvents Then
-						Broadcast(ObjectAuditEventType, ID)
+						Broadcast(ObjectAuditEventType, value)
 					End If
 					dltResult.Result = IMethodResult.MethodResultStatus.Success
 				Else

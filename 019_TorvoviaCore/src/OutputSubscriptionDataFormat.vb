@@ -640,7 +640,7 @@ Partial Public Class OutputSubscriptionDataFormat
         Dim methodResult As Interfaces.IMethodResult = New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
           ' broadcast that this item has been deleted
-          If broadCastEvents Then Broadcast(action, ID)
+          If broadCastEvents Then Broadcast(action, value)
           methodResult.Result = Interfaces.IMethodResult.MethodResultStatus.OK
         Else
           methodResult.Result = Interfaces.IMethodResult.MethodResultStatus.Failed

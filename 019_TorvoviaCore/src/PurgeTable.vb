@@ -691,7 +691,7 @@ Partial Public Class PurgeTable
                 Dim remoteResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, remoteResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(deleteAction, ID)
+                        Broadcast(deleteAction, value)
                     End If
                     remoteResult.Result = IMethodResult.MethodResultStatus.Valid
                 Else

@@ -496,7 +496,7 @@ Partial Public Class PurgeTableType
                 Dim m As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, m.ErrorMessage) Then
                     ' Broadcast change to all connected clients
-                    If broadCastEvents Then Broadcast(objEvent, ID)
+                    If broadCastEvents Then Broadcast(objEvent, value)
                     m.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     m.Result = IMethodResult.MethodResultStatus.DatabaseFail

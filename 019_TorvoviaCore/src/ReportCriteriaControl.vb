@@ -756,7 +756,7 @@ Partial Public Class ReportCriteriaControl
         Dim result = New MethodResult()
 
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(objectEventType, ID)
+          If broadCastEvents Then Broadcast(objectEventType, value)
           result.Result = IMethodResult.MethodResultStatus.Successful
         Else
           result.Result = IMethodResult.MethodResultStatus.Unsuccessful

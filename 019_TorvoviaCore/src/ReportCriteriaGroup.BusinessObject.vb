@@ -542,7 +542,7 @@ Partial Public Class ReportCriteriaGroup
                  ISystemArguments.ClientTypeIndex.WebClientRPC
                 mr = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(EventType, ID)
+                    If broadCastEvents Then Broadcast(EventType, value)
                     mr.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     mr.Result = IMethodResult.MethodResultStatus.CustomDataLayerError

@@ -521,7 +521,7 @@ Partial Public Class ScheduleDaysOfMonth
             Case ISystemArguments.ClientTypeIndex.WinClient, ISystemArguments.ClientTypeIndex.WebClient
                 ret = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, ret.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(evCode, ID)
+                    If broadCastEvents Then Broadcast(evCode, value)
                     ret.Result = IMethodResult.MethodResultStatus.FAIL_OK
                 Else
                     ret.Result = IMethodResult.MethodResultStatus.Failed

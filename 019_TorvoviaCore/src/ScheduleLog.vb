@@ -1019,7 +1019,7 @@ Partial Public Class ScheduleLog
         Dim result As IMethodResult = New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
           If broadCastEvents Then
-            Broadcast(se, Me.ID)
+            Broadcast(se, value)
           End If
           result.Result = IMethodResult.MethodResultStatus.Success
         Else

@@ -484,7 +484,7 @@ Public Partial Class ScheduleLogImportance
       Case ISystemArguments.ClientTypeIndex.RadRestClient, ISystemArguments.ClientTypeIndex.RadSystemsClient ' Web Service Method
         radClientResult = New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, radClientResult.ErrorMessage) Then
-          If broadCastEvents Then Me.Broadcast(a, ID)
+          If broadCastEvents Then Me.Broadcast(a, value)
           radClientResult.Result = ResultStatus.Successful
         Else
           radClientResult.Result = ResultStatus.Failed

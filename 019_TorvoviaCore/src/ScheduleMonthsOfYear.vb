@@ -745,7 +745,7 @@ End Function
                 Dim mr As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mr.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(rAction, ID)
+                        Broadcast(rAction, value)
                     End If
                     mr.Result = Interfaces.IMethodResult.MethodResultStatus.Success
                 Else

@@ -790,7 +790,7 @@ Partial Public Class ScheduleTimeInterval
 			Case ISystemArguments.ClientTypeIndex._Layer, ISystemArguments.ClientTypeIndex._WCFDataServer
 				retResult = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, retResult.ErrorMessage) Then
-					If broadCastEvents Then Broadcast(myResult, ID)
+					If broadCastEvents Then Broadcast(myResult, value)
 					retResult.Result = IMethodResult.MethodResultStatus.Success
 				Else
 					retResult.Result = IMethodResult.MethodResultStatus.DbError

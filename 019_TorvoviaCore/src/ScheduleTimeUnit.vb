@@ -799,7 +799,7 @@ Partial Public Class ScheduleTimeUnit
                     'in an application server, this should be the point of entry, and should use transactions at other level(s) 
                     methodResult = New MethodResult
                     If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, methodResult.ErrorMessage) = True Then
-                        If broadCastEvents Then Me.Broadcast(action, ID)
+                        If broadCastEvents Then Me.Broadcast(action, value)
                         methodResult.Result = IMethodResult.MethodResultStatus.Successful
                     Else
                         methodResult.Result = IMethodResult.MethodResultStatus.Failed

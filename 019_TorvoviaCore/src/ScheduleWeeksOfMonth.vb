@@ -509,7 +509,7 @@ Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatu
 				' Call the Delete method via API.
 				Dim MethodResult As New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, MethodResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(action, ID)
+                    If broadCastEvents Then Broadcast(action, value)
 					MethodResult.Result = MethodResultStatus.Pass
                 Else
 					MethodResult.Result = MethodResultStatus.Failure

@@ -775,7 +775,7 @@ Partial Public Class Statistic
                 Dim ret = New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, Me.EnforceDelete, ret.ErrorMessage) Then
                     'Broadcast that this record has been deleted
-                    If broadCastEvents Then Me.Broadcast(zalbeRexAction, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(zalbeRexAction, value)
                     ret.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     ret.Result = IMethodResult.MethodResultStatus.FailedDataProvider

@@ -598,7 +598,7 @@ Partial Public Class SubscriberQueryExample
                                                  EnforceDelete,
                                                  retval.ErrorMessage) = True Then
           If broadCastEvents = True Then
-            Broadcast(action, ID)
+            Broadcast(action, value)
           End If
           retval.Result = MethodResultStatus.Successful
         Else

@@ -634,7 +634,7 @@ Partial Public Class Subscription
                     ' run for them.
                     If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, lMethodResult.ErrorMessage) = True Then
                         If broadCastEvents Then
-                            Broadcast(action, Me.ID)
+                            Broadcast(action, value)
                         End If
                         lMethodResult.Result = IMethodResult.MethodResultStatus.Success
                     Else

@@ -548,7 +548,7 @@ Partial Public Class SubscriptionType
         Dim returnResult As New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, returnResult.ErrorMessage) Then
           If broadCastEvents Then
-            Me.Broadcast(metaData, Me.ID)
+            Me.Broadcast(metaData, value)
           End If
           returnResult.Result = IMethodResult.MethodResultStatus.SUCCESS
         Else

@@ -660,7 +660,7 @@ Partial Public Class TranslatableControl
                 Dim rRestResult As New MethodResult
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rRestResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(action, ID)
+                    If broadCastEvents Then Broadcast(action, value)
                     rRestResult.Result = IMethodResult.MethodResultStatus.OK
                 Else
                     rRestResult.Result = IMethodResult.MethodResultStatus.ERR_Exception

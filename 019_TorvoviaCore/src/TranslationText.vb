@@ -596,7 +596,7 @@ Partial Public Class TranslationText
             Case Interfaces.ISystemArguments.ClientTypeIndex.RDP, Interfaces.ISystemArguments.ClientTypeIndex.RDPWithClientDatasets
                 Dim rdpResult As MethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, rdpResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(Interfaces.IObjectEvents.zalbeRexAction.ObjectDeleted, ID)
+                    If broadCastEvents Then Broadcast(Interfaces.IObjectEvents.zalbeRexAction.ObjectDeleted, value)
                     rdpResult.Result = Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
                     rdpResult.Result = Interfaces.IMethodResult.MethodResultStatus.SaveFailedUpdateError

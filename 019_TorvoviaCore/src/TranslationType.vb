@@ -724,7 +724,7 @@ Partial Public Class TranslationType
                 Dim serviceMethodResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, serviceMethodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.defDeleteAction, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.defDeleteAction, value)
                     End If
                     serviceMethodResult.Result = IMethodResult.MethodResultStatus.OK
                 Else

@@ -615,6 +615,7 @@ Public Class CustomerFile
             For i As Integer = 0 To unCheckedValues.Length - 1
                 iUnCheckedValue = CType(unCheckedValues(i), Integer)
                 .ClearFilterParameters()
+                .Id = iUnCheckedValue
                 If RecordExists(objCheckedListfilter) Then
                     Me.EnforceDelete = True
                     Dim result = DeleteRecordsByFilterArguments(objCheckedListfilter, False, True)

@@ -573,6 +573,7 @@ Public Overrides Function SaveCheckedListData(datObject As IDataObject, parentOb
       Dim id As Integer = unCheckedValues(i)
 
       .ClearFilterParameters()
+      .Id("=") = id
       If RecordExists(args) Then
         EnforceDelete = True
         MethRes = DeleteRecordsByFilterArguments(args, False, True)

@@ -468,6 +468,7 @@ Public Class DespatchProductSummaryType
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim lookupId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = lookupId
                         If Me.RecordExists(fa) Then
                             Me.EnforceDelete = True
                             Dim myResult As Torvovia.Interfaces.IMethodResult = Me.DeleteRecordsByFilterArguments(fa, False, True)

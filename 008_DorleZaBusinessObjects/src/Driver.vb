@@ -613,6 +613,7 @@ Public Class Driver
                     For intIndex As Integer = 0 To unCheckedValues.Length - 1
                         childId = CInt(unCheckedValues(intIndex))
                         .ClearFilterParameters()
+                        .Id("=") = childId
 
                         If RecordExists(filtrArgs) Then
                             EnforceDelete = True

@@ -739,6 +739,7 @@ RadListFilter(True, 0)>
                     For ix As Integer = 0 To unCheckedValues.Length - 1
                         Dim value As Integer = CType(unCheckedValues(ix), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = value
                         ' EnforceDelete is set before the delete and is not reset afterwards,
                         ' so it stays True on this object after the loop.
                         If Me.RecordExists(myArgs) Then

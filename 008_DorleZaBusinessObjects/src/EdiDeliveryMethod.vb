@@ -706,6 +706,7 @@ Public Class EdiDeliveryMethod
 				value = CInt(unCheckedValues(x))
 
 				.ClearFilterParameters()
+				.Id = value
 
 				If RecordExists(filterArgs) Then
 					' EnforceDelete stays set on this instance after the loop, so later

@@ -553,6 +553,7 @@ Public Class EdiDeliveryMethodType
                     For I As Int32 = 0 To (unCheckedValues.Length - 1)
                         itemId = CType(unCheckedValues(I), Int32)
                         .ClearFilterParameters()
+                        .Id("=") = itemId
 
                         If Me.RecordExists(iFilterArguments) Then
                             ' EnforceDelete stays True on this instance after the loop ends,

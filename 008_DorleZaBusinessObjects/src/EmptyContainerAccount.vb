@@ -576,6 +576,7 @@ Public Class EmptyContainerAccount
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim UncheckedValue As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = UncheckedValue
                         If RecordExists(filterArgs) = True Then
                             EnforceDelete = True            'Force record to be deleted regardless of whether or not it breaks referential integrity.
                             Dim oResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

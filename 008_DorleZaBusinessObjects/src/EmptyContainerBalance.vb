@@ -688,6 +688,7 @@ Public Class EmptyContainerBalance
                     For idx = 0 To unCheckedValues.Length - 1
                         Dim uncheckedId As Integer = unCheckedValues(idx)
                         .ClearFilterParameters()
+                        .Id = uncheckedId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays True on this instance after the loop. Later
                             ' DeleteRecord calls then skip the soft-delete early return, and

@@ -887,6 +887,7 @@ Public Class EmptyContainerTransaction
 			For index = 0 To unCheckedValues.Length - 1
 				ObjIdToManage = CInt(unCheckedValues(index))
 				.ClearFilterParameters()
+				.Id("=") = ObjIdToManage
 				If RecordExists(selArgs) Then
 					' EnforceDelete stays set on this object after the loop, so later deletes
 					' through it also skip the soft-delete check.

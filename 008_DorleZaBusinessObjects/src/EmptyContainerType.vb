@@ -712,6 +712,7 @@ Public Class EmptyContainerType
                 Dim thisId As Integer = CInt(unCheckedValues(i))
 
                 .ClearFilterParameters()
+                .Id = thisId
 
                 'check if the record with the particular child and parent id exists
                 If RecordExists(filterArgs) Then

@@ -903,6 +903,7 @@ Public Class EntityBankAccount
           For i As Integer = 0 To unCheckedValues.Length - 1
             Dim childKey As Integer = CInt(unCheckedValues(i))
             .ClearFilterParameters()
+            .Id = childKey
             If RecordExists(filterArgs) Then
               EnforceDelete = True
               Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -927,6 +927,7 @@ Public Class EntityCommunication
                     For i As Integer = 0 To unCheckedValues.Length - 1 'Delete the newly unchecked data values
                         iValue = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = iValue
                         If RecordExists(filter) Then
                             'Before we delete, enable the deletion of the record
                             EnforceDelete = True

@@ -649,6 +649,7 @@ Public Class EntityCommunicationType
         For i As Integer = 0 To unCheckedValues.Length - 1
             Dim value As Integer = CInt(unCheckedValues(i))
             args.ClearFilterParameters()
+            args.Id = value
             If RecordExists(args) = True Then
                 EnforceDelete = True 'need to enforce deletion of joining record   
                 Dim method As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)

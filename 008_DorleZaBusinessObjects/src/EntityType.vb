@@ -469,6 +469,7 @@ Partial Public Class EntityType
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim iChildId As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id = iChildId
                 If Me.RecordExists(args) Then
                     Me.EnforceDelete = True
                     ' EnforceDelete is set first so that records already marked deleted are still

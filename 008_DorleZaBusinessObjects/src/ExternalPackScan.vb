@@ -415,6 +415,7 @@ Public Class ExternalPackScan
                   Dim listId As Integer = unCheckedValues(i)
                   '    ... Delete record if it exists otherwise do nothing.
                   .ClearFilterParameters()
+                  .Id("=") = listId
                   If RecordExists(CType(filterArgs, IFilterArguments)) = True Then
                      Me.EnforceDelete = True
                      Dim result As IMethodResult = Me.DeleteRecordsByFilterArguments(CType(filterArgs, IFilterArguments), False, True)

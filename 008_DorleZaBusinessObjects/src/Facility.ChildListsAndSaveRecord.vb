@@ -608,6 +608,7 @@ Partial Public Class Facility
                 iDataValue = CInt(unCheckedValues(i))
                 'If exists then delete
                 .ClearFilterParameters()
+                .Id("=") = iDataValue
                 If RecordExists(oFa) Then
                     ' Set before the delete call. The first failed delete stops the loop, and
                     ' earlier deletions are kept.

@@ -618,6 +618,7 @@ Public Class FacilityCostsTemplate
                     For child As Int32 = 0 To unCheckedValues.Length - 1
                         Dim checkedId As Int32 = CType(unCheckedValues(child), Int32)
                         .ClearFilterParameters()
+                        .Id("=") = checkedId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete is set on this object and stays set for every later
                             ' delete it performs.

@@ -469,6 +469,7 @@ Public Class FacilityDespatchEdiReportFormat
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim uncCheckedValuesCast As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id = uncCheckedValuesCast
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim res As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

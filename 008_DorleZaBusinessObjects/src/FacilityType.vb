@@ -591,6 +591,7 @@ Public Class FacilityType
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedId
                         If RecordExists(oFN) Then
                             EnforceDelete = True
                             Dim mr As IMethodResult = DeleteRecordsByFilterArguments(oFN, False, True)

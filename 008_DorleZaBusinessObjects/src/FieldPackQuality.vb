@@ -438,6 +438,7 @@ Imports System.Data.Common
                         thisId = CInt(unCheckedValues(i))
 
                         .ClearFilterParameters()
+                        .Id = thisId
                         If Me.RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             mResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

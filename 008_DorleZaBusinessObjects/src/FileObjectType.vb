@@ -942,6 +942,7 @@ Public Class FileObjectType
                     Dim fileObjectTypeId As Integer = unCheckedValues(i)
 
                     filterArgs.ClearFilterParameters()
+                    filterArgs.Id("=") = fileObjectTypeId
 
                     If Me.RecordExists(filterArgs) Then
 

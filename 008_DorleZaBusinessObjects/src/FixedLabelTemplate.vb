@@ -674,6 +674,7 @@ Public Class FixedLabelTemplate
 					For cnt = 0 To unCheckedValues.Length - 1
 						Dim value As Integer = CInt(unCheckedValues(cnt))
 						.ClearFilterParameters()
+						.Id("=") = value
 						If RecordExists(filterArgs) Then
 							Dim iResult As IMethodResult
 							EnforceDelete = True

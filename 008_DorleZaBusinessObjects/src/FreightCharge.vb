@@ -623,6 +623,7 @@ Public Class FreightCharge
                 Dim lValue As Integer = CType(unCheckedValues(lUnCheckCount), Integer)
 
                 .ClearFilterParameters()
+                .Id = lValue
 
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True

@@ -603,6 +603,7 @@ Imports System.IO
                     For i As Integer = 0 To iMax
                         intChildKey = CInt(unCheckedValues(i)) '' Child Key Array
                         .ClearFilterParameters()
+                        .Id("=") = intChildKey
                         If RecordExists(f) Then
                             EnforceDelete = True
                             Dim dr As IMethodResult = DeleteRecordsByFilterArguments(f, False, True)

@@ -623,6 +623,7 @@
 			For index = 0 To unCheckedValues.Length - 1
                 Dim v As Integer = CType(unCheckedValues(index), Integer)
                 .ClearFilterParameters()
+                .Id("=") = v
                 If Not Me.RecordExists(f) Then Continue For
                 Me.EnforceDelete = True
                 Dim result As Torvovia.Interfaces.IMethodResult = Me.DeleteRecordsByFilterArguments(f, False, True)

@@ -544,6 +544,7 @@ Imports System.Runtime.Serialization
                     For x As Integer = 0 To unCheckedValues.Length - 1
                         vId = CInt(unCheckedValues(x))
                         .ClearFilterParameters()
+                        .Id("=") = vId
                         ' Check if a record is already there
                         If RecordExists(f) Then
                             ' Remove this record

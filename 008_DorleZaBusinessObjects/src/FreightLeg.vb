@@ -1138,6 +1138,7 @@ Public Class FreightLeg
 
                 ' Create a new record...remove and filters set previously 
                 .ClearFilterParameters()
+                .Id = unCheckedId
 
                 ' check if record is in db 
                 If Me.RecordExists(filterArgs) Then

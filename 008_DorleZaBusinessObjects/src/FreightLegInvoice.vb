@@ -698,6 +698,7 @@ Public Class FreightLegInvoice
 					For I As Integer = 0 To unCheckedValues.Length - 1
 						Dim childValue As Integer = CInt(unCheckedValues(I))
 						.ClearFilterParameters()
+						.Id = childValue
 						If RecordExists(args) Then
 							' Set .DELETED on all records where values have been unselected by the user ...
 							EnforceDelete = True

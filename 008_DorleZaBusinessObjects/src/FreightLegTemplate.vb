@@ -642,6 +642,7 @@ Public Class FreightLegTemplate
                     For ix As Integer = 0 To unCheckedValues.Length - 1
                         Dim iVal As Integer = unCheckedValues(ix)
                         .ClearFilterParameters()
+                        .Id = iVal
 
                         If RecordExists(iTestOld) = True Then
                             EnforceDelete = True

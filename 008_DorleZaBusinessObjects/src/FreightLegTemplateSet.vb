@@ -530,6 +530,7 @@ Public Class FreightLegTemplateSet
                 Dim existingId As Integer = unCheckedValues(i)
 
                 .ClearFilterParameters()
+                .Id("=") = existingId
                 If RecordExists(args) Then
                     '   Record has been unchecked.  Delete the record.
                     EnforceDelete = True

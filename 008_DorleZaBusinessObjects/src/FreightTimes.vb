@@ -588,6 +588,7 @@ Imports DorleZa.FreshPlatformApiCommunication.FreshPlatformApiEnums
                         lCheckedValue = CType(unCheckedValues(parseIndex), Integer)
 
                         .ClearFilterParameters()
+                        .Id = lCheckedValue
 
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True

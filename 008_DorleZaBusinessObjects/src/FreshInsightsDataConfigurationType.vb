@@ -479,6 +479,7 @@ Public Class FreshInsightsDataConfigurationType
             For i = 0 To unCheckedValues.Length - 1
                 itmId = unCheckedValues(i)
                 .ClearFilterParameters()
+                .Id = itmId
                 If RecordExists(oArgs) = True Then
                     EnforceDelete = True
                     Dim oResult As IMethodResult = DeleteRecordsByFilterArguments(oArgs, False, True)

@@ -583,6 +583,7 @@ Imports Torvovia.Interfaces
                     For j As Integer = 0 To unCheckedValues.Length - 1
                         Dim intChildId As Integer = CInt(unCheckedValues(j))
                         .ClearFilterParameters()
+                        .Id = intChildId
                         If Me.RecordExists(filterArgs) Then
                             ' EnforceDelete is set on this object and stays set after the
                             ' loop, so later deletes through this object also see it.

@@ -560,6 +560,7 @@ Public Class FreshPlatformReportFilterType
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedId
                         If RecordExists(args) Then
                             EnforceDelete = True
                             ' The first failed delete is returned, and the remaining unchecked

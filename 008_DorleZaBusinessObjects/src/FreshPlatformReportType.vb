@@ -430,6 +430,7 @@ Public Class FreshPlatformReportType
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Id = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = Id
                 If RecordExists(FilterArguments) Then
                     Me.EnforceDelete = True
                     Dim result = Me.DeleteRecordsByFilterArguments(FilterArguments, False, True)

@@ -645,6 +645,7 @@ Public Class FruitLabel
             For iCount As Integer = 0 To unCheckedValues.Length - 1
                 Dim unCheckedIdValue As Integer = CInt(unCheckedValues(iCount))
                 .ClearFilterParameters()
+                .Id = unCheckedIdValue
                 If RecordExists(filterArgs) Then
                     Dim rc As Torvovia.Interfaces.IMethodResult
                     Me.EnforceDelete = True

@@ -449,6 +449,7 @@ Imports System.Runtime.Serialization
 				' Ensure the record we are querying exists before attempting to delete it.
 
 				.ClearFilterParameters()
+				.Id("=") = value
 				If RecordExists(filterArgs) Then
 					EnforceDelete = True   ' This flags the fact that we "really, really" want to delete this record.
 					SaveResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -833,6 +833,7 @@ Public Class GSTRate
 
                         Dim unCheckedId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedId
                         If RecordExists(CType(filterArgs, IFilterArguments)) Then
                             ' EnforceDelete stays True on this instance after the loop, so
                             ' later DeleteRecord calls on it skip the already-deleted

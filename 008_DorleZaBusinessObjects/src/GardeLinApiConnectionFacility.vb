@@ -515,6 +515,7 @@ Public Class GardeLinApiConnectionFacility : Inherits Torvovia.Core.BaseBusiness
           For n As Integer = 0 To unCheckedValues.Length - 1
             Dim unCheckedValue As Integer = unCheckedValues(n)
             .ClearFilterParameters()
+            .Id = unCheckedValue
             If RecordExists(dFilter) Then
               ' EnforceDelete stays True on this instance after the method returns, which
               ' changes later DeleteRecord and delete-filter behaviour.

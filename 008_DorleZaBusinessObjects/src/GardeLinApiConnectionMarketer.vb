@@ -511,6 +511,7 @@ Imports System.Data.Common
                     For recordSelect As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedValue As Integer = CInt(unCheckedValues(recordSelect))
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedValue
                         If Me.RecordExists(filterArgs:=CType(filterArgs, IFilterArguments)) Then
                             ' EnforceDelete stays True on this instance after the loop. Later
                             ' DeleteRecord calls on it skip the already-deleted shortcut, and

@@ -441,6 +441,7 @@ Public Class GardeLinExportRule
             myId = CInt(unCheckedValues(count))
             With myFilterArgs
                 .ClearFilterParameters()
+                .Id("=") = myId
                 If Me.RecordExists(myFilterArgs) Then
                     Me.EnforceDelete = True
                     Dim myMethodResult = Me.DeleteRecordsByFilterArguments(myFilterArgs, False, True)

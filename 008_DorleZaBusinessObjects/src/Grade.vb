@@ -920,6 +920,7 @@ Public Class Grade
                         Dim existingObjectIdValue As Integer = CInt(unCheckedValues(i))
 
                         .ClearFilterParameters()
+                        .Id("=") = existingObjectIdValue
                         If RecordExists(filterArgs) = True Then
                             EnforceDelete = True
                             oMR = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -944,6 +944,7 @@ Public Class Grader : Inherits BaseBusinessClass
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim unSelectedId As Integer = CType(unCheckedValues(i), Integer)
                 .ClearFilterParameters()
+                .Id = unSelectedId
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim res As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -455,6 +455,7 @@ Public Overrides Function SaveCheckedListData(datObject As Torvovia.Interfaces.I
 						For n As Integer = 0 To unCheckedValues.Length - 1
 							iId = unCheckedValues(n)
 							.ClearFilterParameters()
+							.Id = iId
 							If RecordExists(fa) Then
 								' EnforceDelete stays True on this object after the loop, so
 								' later deletes through it are also enforced.

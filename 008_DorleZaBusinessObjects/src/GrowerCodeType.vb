@@ -685,6 +685,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
      For idx = 0 To (unCheckedValues.Length - 1)
        Dim unCheckedId As Integer = CType(unCheckedValues(idx), Integer)
        .ClearFilterParameters()
+       .Id("=") = unCheckedId
        If Me.RecordExists(filterArgs) Then
          ' Record exists.
          ' Delete it.

@@ -760,6 +760,7 @@ Public Class GrowerPayment
                     For Index = 0 To unCheckedValues.Length - 1
                         Dim selectedId As Integer = CInt(unCheckedValues(Index))
                         .ClearFilterParameters()
+                        .Id("=") = selectedId
 
                         If Me.RecordExists(FilterArgs) Then
                             ' Do Remove

@@ -903,6 +903,7 @@ Public Class GrowerPaymentDeductionLine
 					For idx As Integer = 0 To unCheckedValues.Length - 1
 						Dim uncheckedId As Integer = unCheckedValues(idx)
 						.ClearFilterParameters()
+						.Id = uncheckedId
 						If RecordExists(filterArgs) Then
 							EnforceDelete = True
 							Dim mResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

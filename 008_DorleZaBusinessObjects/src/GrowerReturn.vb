@@ -563,6 +563,7 @@ Imports Torvovia.Core
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         myValue = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = myValue
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim result As Torvovia.Interfaces.IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -472,6 +472,7 @@ Imports System.Data.SqlClient
                         For i = 0 To unCheckedValues.Length - 1
                             Dim spuId As Integer = CInt(unCheckedValues(i))
                             .ClearFilterParameters()
+                            .Id("=") = spuId
                             If RecordExists(filterArgs) Then
                                 ' EnforceDelete is left True on this instance after the loop, so
                                 ' later deletes through it skip the already-deleted shortcut.

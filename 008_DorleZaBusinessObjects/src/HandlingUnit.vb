@@ -703,6 +703,7 @@ Public Class HandlingUnit
                     For _iCount As Integer = 0 To unCheckedValues.Length - 1
                         Dim _unCheckedValue As Integer = unCheckedValues(_iCount)
                         .ClearFilterParameters()
+                        .Id = _unCheckedValue
                         If Me.RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             Dim result As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -591,6 +591,7 @@ Public Class HardwareCommsMethod
                     For recCount As Integer = 0 To unCheckedValues.Length - 1
                         Dim selectedKey As Integer = CInt(unCheckedValues(recCount))
                         .ClearFilterParameters()
+                        .Id = selectedKey
                         If Me.RecordExists(filterArgs) Then
 
                             Me.EnforceDelete = True

@@ -501,6 +501,7 @@ Public Class HardwareDataFormat
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim unCheckedKey As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id = unCheckedKey
                 If RecordExists(filterArgs) Then
                     Me.EnforceDelete = True
                     Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -651,6 +651,7 @@ UIHint("HiddenInput")>
       For i As Integer = 0 To unCheckedValues.Length - 1
         Dim primaryId As Integer = CInt(unCheckedValues(i))
         .ClearFilterParameters()
+        .Id = primaryId
         If RecordExists(args) Then
           EnforceDelete = True
           Dim mr As IMethodResult = Me.DeleteRecordsByFilterArguments(args, False, True)

@@ -578,6 +578,7 @@ Public Class IdentifyingTag
 				' Now delete any existing record
 
 				.ClearFilterParameters()
+				.Id("=") = intUnChecked
 
 				If RecordExists(identifyingTagsArgs) Then
 

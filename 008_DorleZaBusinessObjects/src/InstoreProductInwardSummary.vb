@@ -698,6 +698,7 @@ Public Class InstoreProductInwardSummary
                         Dim OtherId As Integer
                         OtherId = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id("=") = OtherId
 
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True ' Delete enforced regardless

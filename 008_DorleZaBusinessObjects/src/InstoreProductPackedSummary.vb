@@ -466,6 +466,7 @@ Public Class InstoreProductPackedSummary
                     Dim valueKey As Integer = unCheckedValues(i)
                     With filterArgs
                         .ClearFilterParameters()
+                        .Id = valueKey
 
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays True after this loop, so later DeleteRecord

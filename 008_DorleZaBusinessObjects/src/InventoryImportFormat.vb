@@ -777,6 +777,7 @@ Public Class InventoryImportFormat
                     For ctr As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CInt(unCheckedValues(ctr))
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete is left True on this instance after the loop, so later
                             ' calls to DeleteRecord skip the already-deleted shortcut.

@@ -501,6 +501,7 @@ Public Class InvoiceApproval
 						Dim itemId As Integer = CInt(unCheckedValues(i))
 
 						.ClearFilterParameters()
+						.Id = itemId
 						If Me.RecordExists(filters) Then
 							' EnforceDelete stays True on this object after the call returns.
 							Me.EnforceDelete = True

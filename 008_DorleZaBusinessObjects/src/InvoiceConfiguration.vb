@@ -756,6 +756,7 @@ Public Class InvoiceConfiguration
             For li As Integer = 0 To unCheckedValues.Length - 1
                 Dim val As Integer = unCheckedValues(li)
                 .ClearFilterParameters()
+                .Id = val
                 If Me.RecordExists(filterargs) Then
                     Me.EnforceDelete = True
                     'Delete Here

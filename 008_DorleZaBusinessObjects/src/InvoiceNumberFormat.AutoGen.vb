@@ -539,6 +539,7 @@ Partial Public Class InvoiceNumberFormat
                     For i = 0 To unCheckedValues.Length - 1
                         Dim uncheckedValue As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = uncheckedValue
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim DeleteRecordByFilterArgumentsResult As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

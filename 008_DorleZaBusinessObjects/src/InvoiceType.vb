@@ -718,6 +718,7 @@ Public Class InvoiceType
                         cv = CType(unCheckedValues(idx), Integer)
 
                         .ClearFilterParameters()
+                        .Id = cv
 
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True

@@ -533,6 +533,7 @@ Public Class InwardReceiptCharacteristic
                     For iRowCount = 0 To unCheckedValues.Length - 1
                         Dim iValue As Integer = CType(unCheckedValues(iRowCount), Integer)
                         .ClearFilterParameters()
+                        .Id = iValue
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             Dim deleteResult As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

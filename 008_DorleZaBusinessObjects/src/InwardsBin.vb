@@ -583,6 +583,7 @@ Imports System.ComponentModel.DataAnnotations
           For J = 0 To unCheckedValues.Length - 1 Step 1
             Dim iValue As Integer = unCheckedValues(J)
             .ClearFilterParameters()
+            .Id = iValue
             If RecordExists(tmpFilterArgs) Then
               EnforceDelete = True
               mr = DeleteRecordsByFilterArguments(tmpFilterArgs, False, True)

@@ -671,6 +671,7 @@ Partial Public Class InwardsReceipt
                For j = 0 To unCheckedValues.Length - 1
                   lProductId = CType(unCheckedValues(j), Integer)
                   .ClearFilterParameters()
+                  .Id = lProductId
                   If RecordExists(arfArgs) Then
                      EnforceDelete = True
                      Dim mr As IMethodResult = DeleteRecordsByFilterArguments(arfArgs, False, True)

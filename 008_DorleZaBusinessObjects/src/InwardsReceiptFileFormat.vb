@@ -454,6 +454,7 @@ Public Class InwardsReceiptFileFormat
             For iIndex As Integer = 0 To unCheckedValues.Length - 1
                 iChildId = CInt(unCheckedValues(iIndex))
                 .ClearFilterParameters()
+                .Id = iChildId
                 If RecordExists(filterArgs) Then
                     ' EnforceDelete is set on this instance and is not reset afterwards, so
                     ' later DeleteRecord calls on the same object also skip the

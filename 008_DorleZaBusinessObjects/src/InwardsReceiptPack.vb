@@ -649,6 +649,7 @@ Public Class InwardsReceiptPack
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim check As Integer = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id = check
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             Dim saveResult As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -727,6 +727,7 @@ Imports System.ComponentModel.DataAnnotations
         For i = 0 To unCheckedValues.Length - 1
             value = CInt(unCheckedValues(i))
             args.ClearFilterParameters()
+            args.Id = value
 
             'Check if there is a record to delete
             If Me.RecordExists(args) Then

@@ -510,6 +510,7 @@ RadPropertyKey(InwardsReceiptPalletSummary.TABLE_NAME, "PalletTypeId"),
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         value = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id("=") = value
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim mrDel As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -538,6 +538,7 @@ Public Class InwardsReceiptStatus
           For i As Integer = 0 To unCheckedValues.Length - 1  'Remove this record as it is now unchecked
             Dim removePrimaryKeyValue As Integer = CType(unCheckedValues(i), Integer)
             .ClearFilterParameters()
+            .Id = removePrimaryKeyValue
             If Me.RecordExists(filterArgs) Then
               EnforceDelete = True
               Dim methodResult As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

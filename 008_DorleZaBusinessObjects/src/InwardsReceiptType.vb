@@ -515,6 +515,7 @@ Public Class InwardsReceiptType
           For i As Integer = 0 To unCheckedValues.Length - 1
             Dim m_aUnCheckedId As Integer = CInt(unCheckedValues(i))
             .ClearFilterParameters()
+            .Id("=") = m_aUnCheckedId
             If RecordExists(filterArgs) Then
               Me.EnforceDelete = True
               Dim deleteResult As Torvovia.Interfaces.IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

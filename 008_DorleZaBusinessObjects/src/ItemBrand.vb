@@ -617,6 +617,7 @@ Public Class ItemBrand
 					For i As Integer = 0 To unCheckedValues.Length - 1
 						Dim val As Integer = CInt(unCheckedValues(i))
 						.ClearFilterParameters()
+						.Id = val
 						If Me.RecordExists(filterArgs) Then
 							Me.EnforceDelete = True
 							Dim deleteResult As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -726,6 +726,7 @@ Imports Torvovia.Interfaces
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim getId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = getId
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
 

@@ -660,6 +660,7 @@ Public Class LabourRole
                     For i = 0 To unCheckedValues.Length - 1
                         mCheckedValue = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = mCheckedValue
                         If RecordExists(mFields) Then
                             Me.EnforceDelete = True
                             Dim mtdResult As IMethodResult = DeleteRecordsByFilterArguments(mFields, False, True)

@@ -575,6 +575,7 @@ Public Class LabourRoleOffset
                 For index As Integer = 0 To unCheckedValues.Length - 1
                     labourRoleOffsetId = CInt(unCheckedValues(index))
                     .ClearFilterParameters()
+                    .Id("=") = labourRoleOffsetId
 
                     If Me.RecordExists(filterArgs) Then
                         Me.EnforceDelete = True 'No need to check Dependancies as Must be OK - Its in a UNION table - Only parents have Deps

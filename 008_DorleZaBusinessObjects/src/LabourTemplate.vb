@@ -559,6 +559,7 @@ Public Class LabourTemplate
           For i = 0 To unCheckedValues.Length - 1
             Dim iValue As Integer = unCheckedValues(i)
             .ClearFilterParameters()
+            .Id("=") = iValue
 
             If RecordExists(arg) Then
               EnforceDelete = True

@@ -652,6 +652,7 @@ Public Class LabourTemplateRole
 			For i = 0 To unCheckedValues.Length - 1
 				Dim checkedValue As Integer = CInt(unCheckedValues(i))
 				.ClearFilterParameters()
+				.Id = checkedValue
 				If Me.RecordExists(filterArgs) Then
 					EnforceDelete = True
 					Dim retMessage = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -402,6 +402,7 @@ Public Class LabourTemplateType
             ' Delete if required
             Dim thisId As Integer = CInt(unCheckedValues(intRow))
             .ClearFilterParameters()
+            .Id("=") = thisId
             If RecordExists(filterArgs) Then
               ' Record exists and should not so delete it by force
               EnforceDelete = True

@@ -486,6 +486,7 @@ Public Class Levy
                         Dim optionId As Integer = CInt(unCheckedValues(i))
 
                         .ClearFilterParameters()
+                        .Id("=") = optionId
 
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True

@@ -527,6 +527,7 @@ System.ComponentModel.DataAnnotations.UIHint("HiddenInput")>
 						Dim iValue As Integer = CInt(unCheckedValues(iLoop))
 						' Member of role -> not member of role
 						.ClearFilterParameters()
+						.Id = iValue
 						If Me.RecordExists(filterArgs) Then
 							Me.EnforceDelete = True
 							res = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -466,6 +466,7 @@ Public Class LocationColumn
                         checkedValue = CType(unCheckedValues(i), Integer)
 
                         .ClearFilterParameters()
+                        .Id("=") = checkedValue
 
                         If RecordExists(filterArpdv) Then
 

@@ -540,6 +540,7 @@ Partial Public Class LocationHeight
                 Dim selectedId As Integer = CInt(unCheckedValues(iRow))
 
                 .ClearFilterParameters()
+                .Id("=") = selectedId
                 If RecordExists(CType(filterArgs, IFilterArguments)) Then
                     EnforceDelete = True 'during search for child records, also delete Item records for those child objects
                     Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

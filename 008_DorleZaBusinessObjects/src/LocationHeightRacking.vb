@@ -611,6 +611,7 @@ Partial Public Class LocationHeightRacking
                     For iChe = 0 To unCheckedValues.Length - 1
                         Dim iId As Integer = CInt(unCheckedValues(iChe))
                         .ClearFilterParameters()
+                        .Id = iId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays True on this instance after the method returns,
                             ' so it also applies to later deletes made through the same object.

@@ -275,6 +275,7 @@ Public Class LocationRoom
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim iUncheckedValue As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = iUncheckedValue
 
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True

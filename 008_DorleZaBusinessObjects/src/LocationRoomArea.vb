@@ -612,6 +612,7 @@ Public Class LocationRoomArea
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim iValue As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = iValue
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim mr As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -338,6 +338,7 @@ Public Class LocationRoomDoorLocation
 					For i = 0 To unCheckedValues.Length - 1
 						Dim childIdAsInteger As Integer = CInt(unCheckedValues(i))
 						.ClearFilterParameters()
+						.Id("=") = childIdAsInteger
 						If RecordExists(tempObject) Then
 							EnforceDelete = True
 							Dim result As IMethodResult = DeleteRecordsByFilterArguments(tempObject, False, True)

@@ -504,6 +504,7 @@ Partial Public Class LocationRoomOrientation
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim childId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = childId
                         If RecordExists(args) = True Then
                             EnforceDelete = True
                             Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)

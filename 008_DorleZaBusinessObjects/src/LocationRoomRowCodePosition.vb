@@ -632,6 +632,7 @@ Public Class LocationRoomRowCodePosition
                     For iCtr = 0 To unCheckedValues.Length - 1
                         Dim singleUncheckedID As Integer = CType(unCheckedValues(iCtr), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = singleUncheckedID
                         If RecordExists(DirectCast(fldArgs, IFilterArguments)) Then
                             EnforceDelete = True
                             meth = DeleteRecordsByFilterArguments(fldArgs, False, True)

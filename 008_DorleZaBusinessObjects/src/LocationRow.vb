@@ -624,6 +624,7 @@ Public Class LocationRow
           For iLoop = 0 To unCheckedValues.Length - 1
             Dim childId As Integer = CType(unCheckedValues(iLoop), Integer)
             .ClearFilterParameters()
+            .Id("=") = childId
             If RecordExists(fa) Then
               EnforceDelete = True
               'Code Note: We only Hard Delete these as the view that uses the Deleted Field is

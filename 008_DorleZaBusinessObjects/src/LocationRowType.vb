@@ -426,6 +426,7 @@ Public Class LocationRowType
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim listValue As Integer = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id = listValue
                         If RecordExists(filterArgs) = True Then
                             EnforceDelete = True
                             Dim result As IMethodResult

@@ -441,6 +441,7 @@ Public Class LossType
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim unCheckedRecID As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = unCheckedRecID
                 If Me.RecordExists(iFilterArgs) Then
                     Me.EnforceDelete = True
                     Dim iMethodresult As IMethodResult = Me.DeleteRecordsByFilterArguments(iFilterArgs, False, True) 'pass false for broadcasting, true for ignore warnings

@@ -494,6 +494,7 @@ Public Class Market
 			For i As Integer = 0 To unCheckedValues.Length - 1
 				iPk = unCheckedValues(i)
 				.ClearFilterParameters()
+				.Id = iPk
 				If RecordExists(filterArgs) Then
 					EnforceDelete = True
 					stepResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -1023,6 +1023,7 @@ Public Class MarketVarietyDocs
                             For iLoop As Integer = 0 To unCheckedValues.Length - 1
                                 Dim Id As Integer = CInt(unCheckedValues(iLoop))
                                 .ClearFilterParameters()
+                                .Id("=") = Id
                                 If RecordExists(filterArgs) Then
                                     ' EnforceDelete stays True on this instance after the call,
                                     ' which also changes GetDeleteFilterArguments for later

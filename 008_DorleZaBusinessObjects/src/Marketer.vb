@@ -595,6 +595,7 @@ Public Class Marketer
         For i As Integer = 0 To unCheckedValues.Length - 1
             Dim intUnCheckedId As Integer = CInt(unCheckedValues(i))
             .ClearFilterParameters()
+            .Id = intUnCheckedId
             If RecordExists(objFilter) = True Then
                 Me.EnforceDelete = True
                 Dim result As IMethodResult = Me.DeleteRecordsByFilterArguments(objFilter, False, True)

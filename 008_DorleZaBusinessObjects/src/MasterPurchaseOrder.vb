@@ -1692,6 +1692,7 @@ Public Class MasterPurchaseOrder
                     For index As Integer = 0 To unCheckedValues.Length - 1
                         Dim uncheckedId As Integer = CInt(unCheckedValues(index))
                         .ClearFilterParameters()
+                        .Id = uncheckedId
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             Dim methResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -535,6 +535,7 @@ Public Class MasterPurchaseOrderHandlingUnitSummary
             For ix As Integer = 0 To unCheckedValues.Length - 1
                 Dim _incValue As Integer = CInt(unCheckedValues(ix))
                 .ClearFilterParameters()
+                .Id("=") = _incValue
                 If RecordExists(_filterArgs) Then
                     EnforceDelete = True
                     Dim saveRslt = DeleteRecordsByFilterArguments(_filterArgs, False, True)

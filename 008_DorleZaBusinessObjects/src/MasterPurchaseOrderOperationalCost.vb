@@ -640,6 +640,7 @@ Public Class MasterPurchaseOrderOperationalCost : Inherits BaseBusinessClass
                     For i = 0 To unCheckedValues.Length - 1
                         Dim __id As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = __id
                         If RecordExists(filterArgs) Then
                             ' Ensure there are no incoming links to the record...
                             EnforceDelete = True

@@ -497,6 +497,7 @@ Public Class MasterPurchaseOrderPalletTypeSummary
                     Dim value As Integer = CInt(unCheckedValues(Count))
                     With filterArgs
                         .ClearFilterParameters()
+                        .Id("=") = value
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             Dim lResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -519,6 +519,7 @@ Public Class MobileEntitySyncResult
                     For q As Integer = 0 To unCheckedValues.Length - 1
                         Dim entityId As Integer = CInt(unCheckedValues(q))
                         .ClearFilterParameters()
+                        .Id = entityId
                         If RecordExists(theArgs) Then
                             Me.EnforceDelete = True
                             Dim oResult As IMethodResult = Me.DeleteRecordsByFilterArguments(theArgs, False, True)

@@ -621,6 +621,7 @@ Public Class MobileEntityType
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim RecordToFind As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = RecordToFind
                         If RecordExists(Filter) Then
                             EnforceDelete = True
                             Dim DeleteResult As IMethodResult = DeleteRecordsByFilterArguments(Filter, False, True)

@@ -499,6 +499,7 @@ Public Class MyobArJobNumber
                         newObjectId = CInt(unCheckedValues(objectId))
                         '' set up filter condition. 
                         .ClearFilterParameters()
+                        .Id = newObjectId
 
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays True on this instance after the loop.

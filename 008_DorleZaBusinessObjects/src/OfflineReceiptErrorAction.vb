@@ -536,6 +536,7 @@ Public Class OfflineReceiptErrorAction : Inherits BaseBusinessClass
 					For i = 0 To unCheckedValues.Length - 1
 						Dim _childid As Integer = CInt(unCheckedValues(i))
 						.ClearFilterParameters()
+						.Id("=") = _childid
 						If RecordExists(filterArgs) Then
 							EnforceDelete = True
 							Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, broadCastEvents:=False, ignoreWarnings:=True)

@@ -566,6 +566,7 @@ Public Class OfflineReceiptSyncError
 
                         recordId = CInt(unCheckedValues(idx))
                         .ClearFilterParameters()
+                        .Id = recordId
 
                         '  Remove the records
                         If RecordExists(filterArgs) Then

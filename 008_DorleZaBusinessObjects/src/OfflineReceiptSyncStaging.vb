@@ -486,6 +486,7 @@ Partial Public Class OfflineReceiptSyncStaging
             For idx As Integer = 0 To unCheckedValues.Length - 1
                 value = CInt(unCheckedValues(idx))
                 .ClearFilterParameters()
+                .Id("=") = value
                 If RecordExists(qc) = True Then
                     Me.EnforceDelete = True
                     Dim myResult = DeleteRecordsByFilterArguments(qc, False, True)

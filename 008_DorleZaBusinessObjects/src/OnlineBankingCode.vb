@@ -1040,6 +1040,7 @@ Public Class OnlineBankingCode
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         value = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id = value
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             Dim methResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -344,6 +344,7 @@ Public Class OnlineBankingCodeVariableEnum
                         '<! UnChecked - Ensure there is no relationship record -->
                         Dim unCheckedValue As Integer = CInt(unCheckedValues(c))
                         .ClearFilterParameters()
+                        .Id = unCheckedValue
                         If RecordExists(filtArgs) = True Then
                             EnforceDelete = True
                             Dim result = DeleteRecordsByFilterArguments(filtArgs, False, True)

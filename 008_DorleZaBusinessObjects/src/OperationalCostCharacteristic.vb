@@ -666,6 +666,7 @@ Public Class OperationalCostCharacteristic
             For i = 0 To unCheckedValues.Length - 1
                 Dim unCheckedId As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id = unCheckedId
                 If RecordExists(aFilterArguments) Then
                     ' EnforceDelete is left True on this instance after the loop, so later
                     ' DeleteRecord calls on it skip the deleted-date shortcut.

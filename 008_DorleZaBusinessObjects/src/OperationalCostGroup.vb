@@ -442,6 +442,7 @@ Public Class OperationalCostGroup
 					For i As Integer = 0 To unCheckedValues.Length - 1
 						Dim record_id As Integer = CType(unCheckedValues(i), Integer)
 						.ClearFilterParameters()
+						.Id("=") = record_id
 						If RecordExists(fa) Then
 							Me.EnforceDelete = True
 							Dim mr As IMethodResult = DeleteRecordsByFilterArguments(fa, False, True)

@@ -464,6 +464,7 @@ Public Class OperationalCostObjectType
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedKey As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = unCheckedKey
                         If RecordExists(args) Then
                             ' EnforceDelete stays True after this call, which changes how
                             ' later DeleteRecord calls on this instance treat records already

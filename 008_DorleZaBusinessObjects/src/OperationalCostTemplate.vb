@@ -583,6 +583,7 @@ Public Class OperationalCostTemplate
 
                 ' Delete the record if it exists.
                 .ClearFilterParameters()
+                .Id = cId
                 If RecordExists(args) Then
                     EnforceDelete = True
                     Dim result As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)

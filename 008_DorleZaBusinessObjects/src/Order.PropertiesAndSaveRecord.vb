@@ -731,6 +731,7 @@ Partial Public Class Order
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim intChildId As Integer = unCheckedValues(i)
                 .ClearFilterParameters()
+                .Id("=") = intChildId
                 If RecordExists(args) Then
                     EnforceDelete = True
                     Dim methodResult As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)

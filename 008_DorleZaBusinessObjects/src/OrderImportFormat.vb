@@ -489,6 +489,7 @@ Public Class OrderImportFormat
                     For i As Int32 = 0 To unCheckedValues.Length - 1
                         Dim Id As Int32 = CType(unCheckedValues(i), Int32)
                         .ClearFilterParameters()
+                        .Id = Id
                         If RecordExists(f) Then
                             Me.EnforceDelete = True
                             Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(f, False, True)

@@ -246,6 +246,7 @@ Partial Public Class OrderLine
                         Dim fieldId As Integer = CInt(unCheckedValues(iIndex))
 
                         .ClearFilterParameters()
+                        .Id("=") = fieldId
 
                         'delete link if it exists
                         If RecordExists(filterArgs) Then

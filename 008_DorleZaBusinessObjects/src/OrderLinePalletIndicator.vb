@@ -517,6 +517,7 @@ Public Class OrderLinePalletIndicator
                 Dim iRecId As Integer = CInt(unCheckedValues(iIndex))
                 'Ensure the record is removed from the list
                 .ClearFilterParameters()
+                .Id("=") = iRecId
                 If Me.RecordExists(filterArg) Then
                     ' EnforceDelete stays True on this instance after the loop, and DeleteRecord
                     ' reads it on later calls.

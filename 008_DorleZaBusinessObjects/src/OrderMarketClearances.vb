@@ -447,6 +447,7 @@ Public Class OrderMarketClearances
                     For nIndex As Integer = 0 To unCheckedValues.Length - 1
                         Dim childId As Integer = unCheckedValues(nIndex)
                         .ClearFilterParameters()
+                        .Id = childId
                         If RecordExists(filterArgs) = True Then
                             ' EnforceDelete stays True on this object after the loop and
                             ' affects later calls to DeleteRecord and

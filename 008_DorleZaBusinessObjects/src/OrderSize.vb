@@ -430,6 +430,7 @@ Public Class OrderSize
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedId
                         If RecordExists(CType(filterArgs, IFilterArguments)) Then
                             EnforceDelete = True
                             Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -443,6 +443,7 @@ Public Class OrderStatus
                     For i = 0 To unCheckedValues.Length - 1 'Traverse all unChecked values
                         Dim intValue As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = intValue
                         If RecordExists(myFilterArgs) Then
                             EnforceDelete = True
                             Dim deleteResults As IMethodResult = DeleteRecordsByFilterArguments(myFilterArgs, False, True)

@@ -857,6 +857,7 @@ Public Class OrderTemplate
                 For i As Integer = 0 To unCheckedValues.Length - 1
                     Dim id As Integer = CInt(unCheckedValues(i))
                     .ClearFilterParameters()
+                    .Id = id
                     If RecordExists(fa) Then
                         EnforceDelete = True
                         result = DeleteRecordsByFilterArguments(fa, False, True)

@@ -798,6 +798,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim itemId As Integer = unCheckedValues(i)
                 .ClearFilterParameters()
+                .Id("=") = itemId
                 If RecordExists(filterArgs) Then
                     Me.EnforceDelete = True
                     Dim result As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -442,6 +442,7 @@ Public Class OrderType
             For i = 0 To unCheckedValues.Length - 1
                 Dim myId As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = myId
                 If Me.RecordExists(myFilterArgs) Then
                     With Me
                         Me.EnforceDelete = True

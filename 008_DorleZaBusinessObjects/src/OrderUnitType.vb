@@ -435,6 +435,7 @@ Public Class OrderUnitType
                     For index As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedKey As Integer = CInt(unCheckedValues(index))
                         .ClearFilterParameters()
+                        .Id = unCheckedKey
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim deleteResult As Torvovia.Interfaces.IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -491,6 +491,7 @@ Public Class OrderVariety
                         itemId = CInt(unCheckedValues(count))
 
                         .ClearFilterParameters()
+                        .Id("=") = itemId
                         If RecordExists(myFilterArgs) = True Then
                             Me.EnforceDelete = True
                             Dim myResult As Torvovia.Interfaces.IMethodResult

@@ -508,6 +508,7 @@ Partial Public Class OrderVersion
                         ' Get the Id of value 
                         mValueId = CType(unCheckedValues(mCtr), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = mValueId
                         If RecordExists(filterArgs) Then
                             ' if it exists then we can delete it
                             EnforceDelete = True

@@ -1396,6 +1396,7 @@ Public Overrides Function SaveCheckedListData(datObject As IDataObject, parentOb
 				For iID As Integer = 0 To unCheckedValues.Length - 1
 					Dim unCheckedId As Integer = unCheckedValues(iID)
 					.ClearFilterParameters()
+					.Id = unCheckedId
 					If RecordExists(filterArgs) Then
 						EnforceDelete = True
 						Dim iResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

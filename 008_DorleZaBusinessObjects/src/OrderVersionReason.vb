@@ -470,6 +470,7 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
 		For idx = 0 To unCheckedValues.Length - 1
 			Dim subId As Integer = CInt(unCheckedValues(idx))
 			.ClearFilterParameters()
+			.Id("=") = subId
 			If RecordExists(filterArgs) Then
 				Me.EnforceDelete = True
 				result = DeleteRecordsByFilterArguments(filterArgs, False, True)

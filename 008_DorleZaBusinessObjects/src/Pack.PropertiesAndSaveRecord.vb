@@ -674,6 +674,7 @@ Partial Public Class Pack
                 Dim iCheckedValue As Integer
                 iCheckedValue = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = iCheckedValue
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     methResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

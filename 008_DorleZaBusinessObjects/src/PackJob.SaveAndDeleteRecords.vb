@@ -220,6 +220,7 @@ Partial Public Class PackJob
                     For _Index As Integer = 0 To unCheckedValues.Length - 1
                         Dim _Id As Integer = CInt(unCheckedValues(_Index))
                         .ClearFilterParameters()
+                        .Id("=") = _Id
                         If RecordExists(_FilterArguments) Then
                             ' EnforceDelete stays True on this object after the loop ends.
                             EnforceDelete = True

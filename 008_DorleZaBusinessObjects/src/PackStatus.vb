@@ -489,6 +489,7 @@ Public Class PackStatus
           For index As Integer = 0 To unCheckedValues.Length - 1  'This is a list of record IDs we should delete
             Dim itemId As Integer = CInt(unCheckedValues(index))
             .ClearFilterParameters()
+            .Id = itemId
             If Me.RecordExists(filterArgs) Then
               ' EnforceDelete stays True on this instance after the loop, which affects later
               ' DeleteRecord calls.

@@ -622,6 +622,7 @@ Public Class PackagingLocation
       For i As Integer = 0 To unCheckedValues.Length - 1
         propValue = CType(unCheckedValues(i), Integer)
         .ClearFilterParameters()
+        .Id = propValue
         If RecordExists(filterArgs) Then
           ' This sets the instance flag, and it stays set for later deletes on this object.
           EnforceDelete = True

@@ -956,6 +956,7 @@ End Property
         For i As Integer = 0 To unCheckedValues.Length - 1
           Dim tId As Integer = CInt(unCheckedValues(i))
           .ClearFilterParameters()
+          .Id("=") = tId
           
 
           If RecordExists(filterArgs) Then

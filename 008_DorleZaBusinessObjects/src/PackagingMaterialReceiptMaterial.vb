@@ -721,6 +721,7 @@ Public Class PackagingMaterialReceiptMaterial
                     Dim optionId As Integer = CInt(unCheckedValues(i))
 
                     .ClearFilterParameters()
+                    .Id = optionId
 
                     If RecordExists(filterArgs) Then
                         Me.EnforceDelete = True

@@ -715,6 +715,7 @@ Public Class PackagingMaterialSetMaterial
           For i As Integer = 0 To unCheckedValues.Length - 1
             value = unCheckedValues(i)
             .ClearFilterParameters()
+            .Id("=") = value
             If RecordExists(filterArgs) Then
               ' EnforceDelete stays True on this object after the method returns.
               Me.EnforceDelete = True

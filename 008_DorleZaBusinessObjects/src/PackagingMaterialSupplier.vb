@@ -523,6 +523,7 @@ Public Class PackagingMaterialSupplier
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim idPrimary As Integer = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id = idPrimary
                         If RecordExists(myFilterArguments) Then
                             ' EnforceDelete stays True on this object after the loop and affects
                             ' any later DeleteRecord call on it.

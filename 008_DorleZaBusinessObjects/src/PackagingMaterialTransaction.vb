@@ -606,6 +606,7 @@ Public Class PackagingMaterialTransaction
           For i As Integer = 0 To unCheckedValues.Length - 1
             iUnCheckedValue = CInt(unCheckedValues(i))
             .ClearFilterParameters()
+            .Id = iUnCheckedValue
             If Me.RecordExists(filterArgs) Then
               Me.EnforceDelete = True
               Dim rslt As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

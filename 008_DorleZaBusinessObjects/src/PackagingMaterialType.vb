@@ -437,6 +437,7 @@ Public Class PackagingMaterialType : Inherits Torvovia.Core.BaseBusinessClass
             For iCx As Integer = 0 To unCheckedValues.Length - 1
                 Dim packagingMaterialTypeId As Integer = CInt(unCheckedValues(iCx))
                 .ClearFilterParameters()
+                .Id("=") = packagingMaterialTypeId
                 If RecordExists(args) Then
                     ' record exists delete
                     EnforceDelete = True

@@ -690,6 +690,7 @@ Public Class PackagingPurchaseOrders
                     For i = 0 To unCheckedValues.Length - 1
                         val = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id = val
                         If RecordExists(checkFilterArgs) Then
                             'Unchecked value exists in the Database as a sub record.  Delete it.
                             EnforceDelete = True

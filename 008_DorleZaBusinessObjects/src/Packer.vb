@@ -679,6 +679,7 @@ Public Class Packer
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim checkedId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = checkedId
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             Dim mr As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -789,6 +789,7 @@ Imports DorleZa.Models
                     For index As Integer = 0 To unCheckedValues.Length - 1
                         myId = CInt(unCheckedValues(index))
                         .ClearFilterParameters()
+                        .Id = myId
 
                         If Me.RecordExists(filterArgs) Then
                             EnforceDelete = True

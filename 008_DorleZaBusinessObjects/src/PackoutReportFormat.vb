@@ -549,6 +549,7 @@ Public Class PackoutReportFormat
             For index = 0 To unCheckedValues.Length - 1
                 Dim value As Integer = CInt(unCheckedValues(index))
                 .ClearFilterParameters()
+                .Id = value
                 If RecordExists(filterArgs) = True Then
                     Me.EnforceDelete = True
                     Dim mr As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

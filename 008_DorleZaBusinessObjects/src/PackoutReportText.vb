@@ -759,6 +759,7 @@ Public Class PackoutReportText
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         iID = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = iID
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             result = DeleteRecordsByFilterArguments(filterArgs, False, True)

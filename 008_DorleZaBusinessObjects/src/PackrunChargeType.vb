@@ -1140,6 +1140,7 @@ Public Class PackrunChargeType
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         id = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = id
                         If RecordExists(filter) Then
                             EnforceDelete = True
                             Dim oResultDelete As IMethodResult = DeleteRecordsByFilterArguments(filter, False, True)

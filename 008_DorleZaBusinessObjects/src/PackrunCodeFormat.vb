@@ -437,6 +437,7 @@ Imports DorleZa.DapperObjects
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         myId = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = myId
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -447,6 +447,7 @@ Public Class PackrunCreationFrequency
                     For ctr = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CType(unCheckedValues(ctr), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedId
                         If RecordExists(filterArgs) Then
                             ' invoke a Hard Delete of this record
                             MyBase.EnforceDelete = True

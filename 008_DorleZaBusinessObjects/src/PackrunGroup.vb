@@ -453,6 +453,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
           For i As Integer = 0 To unCheckedValues.Length - 1
             Dim value As Integer = unCheckedValues(i)
             .ClearFilterParameters()
+            .Id = value
             If RecordExists(args) Then
               EnforceDelete = True
               Dim result As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)

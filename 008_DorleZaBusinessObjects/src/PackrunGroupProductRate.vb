@@ -556,6 +556,7 @@ Public Class PackrunGroupProductRate
                     For n As Integer = 0 To unCheckedValues.Length - 1
                         Dim idToRemove As Integer = unCheckedValues(n)
                         .ClearFilterParameters()
+                        .Id("=") = idToRemove
 
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True

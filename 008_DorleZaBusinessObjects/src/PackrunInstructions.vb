@@ -557,6 +557,7 @@ Public Class PackrunInstructions
                     For cnt = 0 To unCheckedValues.Length - 1
                         ckeckedId = CInt(unCheckedValues(cnt))
                         .ClearFilterParameters()
+                        .Id("=") = ckeckedId
                         If Me.RecordExists(filterAgs) = True Then
 
                             ' EnforceDelete stays True on this instance after the loop. A

@@ -720,6 +720,7 @@ Public Class PackrunInvoicePackagingLine
 					For i As Integer = 0 To unCheckedValues.Length - 1
 						Dim id As Integer = CInt(unCheckedValues(i))
 						.ClearFilterParameters()
+						.Id("=") = id
 						If RecordExists(filterArgs) Then
 							EnforceDelete = True
 							myResults = DeleteRecordsByFilterArguments(filterArgs, False, True)

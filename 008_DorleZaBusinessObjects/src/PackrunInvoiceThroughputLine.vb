@@ -783,6 +783,7 @@ Partial Public Class PackrunInvoiceThroughputLine
                 Dim iValue As Integer
                 iValue = CType(unCheckedValues(i), Integer)
                 .ClearFilterParameters()
+                .Id = iValue
 
                 ' If the record is on file then delete it.
                 If RecordExists(filterArgs) Then

@@ -450,6 +450,7 @@ Imports System.ComponentModel.DataAnnotations
                     For intIndex As Integer = 0 To unCheckedValues.Length - 1
                         intUnCheckedValue = CInt(unCheckedValues(intIndex))
                         .ClearFilterParameters()
+                        .Id = intUnCheckedValue
 
                         If RecordExists(myFilterArgs) Then
                             EnforceDelete = True

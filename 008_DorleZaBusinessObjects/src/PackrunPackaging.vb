@@ -591,6 +591,7 @@ Public Class PackrunPackaging
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim thisId As Integer = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id("=") = thisId
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim [oR] As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -525,6 +525,7 @@ Public Class PackrunPackagingMaterialUsage
           For i As Integer = 0 To unCheckedValues.Length - 1
             Dim unCheckedKey As Integer = CInt(unCheckedValues(i))
             .ClearFilterParameters()
+            .Id("=") = unCheckedKey
             If RecordExists(CType(args, IFilterArguments)) Then
               EnforceDelete = True
               Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)

@@ -471,6 +471,7 @@ Public Class PackrunPaymentType
 					For i As Integer = 0 To unCheckedValues.Length - 1
 						itemId = CInt(unCheckedValues(i))
 						.ClearFilterParameters()
+						.Id = itemId
 
 						If Me.RecordExists(filterArgs) Then
 							Me.EnforceDelete = True

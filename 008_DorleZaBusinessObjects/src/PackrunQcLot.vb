@@ -642,6 +642,7 @@ Public Class PackrunQcLot
                     For _uncheckedCtr As Integer = 0 To unCheckedValues.Length - 1
                         Dim _uncheckedId As Integer = unCheckedValues(_uncheckedCtr)
                         .ClearFilterParameters()
+                        .Id = _uncheckedId
                         If RecordExists(_filterArgs) Then
 
                             EnforceDelete = True

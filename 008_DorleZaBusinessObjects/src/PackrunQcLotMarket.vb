@@ -523,6 +523,7 @@ Public Class PackrunQcLotMarket
             For x As Integer = 0 To unCheckedValues.Length - 1
                 Dim FamilyID As Integer = CInt(unCheckedValues(x))
                 .ClearFilterParameters()
+                .Id("=") = FamilyID
                 If RecordExists(fa) Then
                     EnforceDelete = True
                     Dim result As Torvovia.Interfaces.IMethodResult = DeleteRecordsByFilterArguments(fa, False, True)

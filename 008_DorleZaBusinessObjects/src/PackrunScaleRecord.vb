@@ -505,6 +505,7 @@ Public Class PackrunScaleRecord
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         iId = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = iId
                         If RecordExists(sos) Then
                             EnforceDelete = True
                             Dim result As IMethodResult = DeleteRecordsByFilterArguments(sos, False, True)

@@ -444,6 +444,7 @@ Public Overrides Property ConcurTimeStamp() As Byte()
                     For n As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CType(unCheckedValues(n), Integer)
                         .ClearFilterParameters()
+                        .Id = unCheckedId
 
                         If RecordExists(f) Then
                             Me.EnforceDelete = True

@@ -813,6 +813,7 @@ Public Class PackrunSummary
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim itemID As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = itemID
                         If RecordExists(f) Then
                             EnforceDelete = True
                             Dim res As IMethodResult = DeleteRecordsByFilterArguments(f, False, True)

@@ -598,6 +598,7 @@ Imports System.ComponentModel.DataAnnotations
                     For i = 0 To unCheckedValues.Length - 1
                         Dim fieldID As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = fieldID
                         If RecordExists(filterArgs) Then
                             'unchecked record still exists, so needs to be deleted.
                             EnforceDelete = True

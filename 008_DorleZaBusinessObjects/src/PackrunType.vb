@@ -512,6 +512,7 @@ Public Class PackrunType
                         Dim valueId As Integer = CType(unCheckedValues(i), Integer)
 
                         .ClearFilterParameters()
+                        .Id = valueId
 
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True

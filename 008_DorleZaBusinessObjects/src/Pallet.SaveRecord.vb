@@ -258,6 +258,7 @@ Partial Public Class Pallet
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedId
 
 
                         If RecordExists(PalletFilterArguments) Then

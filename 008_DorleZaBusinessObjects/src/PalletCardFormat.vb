@@ -1188,6 +1188,7 @@ Public Class PalletCardFormat
                     childId = CInt(unCheckedValues(i))
                         'Check if record exists
                         .ClearFilterParameters()
+                        .Id("=") = childId
                         If RecordExists(args) Then
                             ' Record does exist so delete it
                             EnforceDelete = True

@@ -464,6 +464,7 @@ Public Class PalletCardType
                     For counter As Integer = 0 To unCheckedValues.Length - 1
                         unCheckedValue = unCheckedValues(counter)
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedValue
                         If Me.RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             Dim mr As Torvovia.Interfaces.IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

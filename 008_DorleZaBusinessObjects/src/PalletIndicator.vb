@@ -569,6 +569,7 @@ Public Class PalletIndicator
 
                         ' /// assign search parameters
                         .ClearFilterParameters()
+                        .Id = itemId
 
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True

@@ -1120,6 +1120,7 @@ Public Class PalletIndicatorType
                     For i = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = unCheckedId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete is set before the delete. It stays set on this object
                             ' afterwards.

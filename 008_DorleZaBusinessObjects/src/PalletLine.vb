@@ -1088,6 +1088,7 @@ Imports DorleZa.Interfaces
                     For n As Integer = 0 To unCheckedValues.Length - 1
                         value = CInt(unCheckedValues(n))
                         .ClearFilterParameters()
+                        .Id("=") = value
                         If RecordExists(filterArguments) Then
 
                             '

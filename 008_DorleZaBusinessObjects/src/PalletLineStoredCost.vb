@@ -719,6 +719,7 @@ Partial Public Class PalletLineStoredCost
                         Dim childId As Integer = CType(unCheckedValues(i), Integer)
 
                         .ClearFilterParameters()
+                        .Id = childId
 
                         If Me.RecordExists(oArgs) Then
                             ' EnforceDelete stays True on this instance after the loop. It

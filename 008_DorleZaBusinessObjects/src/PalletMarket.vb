@@ -421,6 +421,7 @@ Public Class PalletMarket
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim val As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = val
                 If RecordExists(filterArgs) Then
                     ' EnforceDelete is set on this instance and stays set after the loop returns.
                     EnforceDelete = True

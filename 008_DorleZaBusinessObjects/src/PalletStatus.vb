@@ -609,6 +609,7 @@ Partial Public Class PalletStatus
             For idx As Integer = 0 To unCheckedValues.Length - 1
                 unCheckedValue = CInt(unCheckedValues(idx))
                 .ClearFilterParameters()
+                .Id = unCheckedValue
 
                 If RecordExists(datObjects) Then
                     ' The reference table record exists. Delete it.

@@ -469,6 +469,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedKey As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = unCheckedKey
                         If RecordExists(CType(fArgs, IFilterArguments)) Then
                             EnforceDelete = True
                             Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(fArgs, False, True)

@@ -560,6 +560,7 @@ Public Class PalletTreatment
                         Dim unCheckedKey As Integer = CType(unCheckedValues(iIndex), Integer)
 
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedKey
                         If Me.RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             res = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -450,6 +450,7 @@ Imports DorleZa.Models
                For i As Integer = 0 To unCheckedValues.Length - 1
                   Dim unCheckedId As Integer = CInt(unCheckedValues(i))
                   .ClearFilterParameters()
+                  .Id("=") = unCheckedId
                   If RecordExists(objectFilter) Then
                      Me.EnforceDelete = True
                      objResult = DeleteRecordsByFilterArguments(objectFilter, False, True)

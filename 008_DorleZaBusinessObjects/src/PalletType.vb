@@ -1255,6 +1255,7 @@ End Function
                         idval = CType(unCheckedValues(i), Integer)
 
                         .ClearFilterParameters()
+                        .Id = idval
 
                         ' Delete the record if it exists
                         If RecordExists(filterArg) Then

@@ -694,6 +694,7 @@ Public Class PalletiseMode
                         Dim unCheckedId As Integer = CType(unCheckedValues(r), Integer)
                         ' Delete Is record exists (it may have already been deleted.)
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedId
                         If RecordExists(fa) Then
                             EnforceDelete = True
                             Dim mr As IMethodResult = DeleteRecordsByFilterArguments(fa, False, True)

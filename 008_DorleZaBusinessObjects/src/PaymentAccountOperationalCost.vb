@@ -552,6 +552,7 @@ Public Class PaymentAccountOperationalCost
                     For counter As Integer = 0 To unCheckedValues.Length - 1
                         Dim removeId As Integer = CInt(unCheckedValues(counter))
                         .ClearFilterParameters()
+                        .Id = removeId
                         If RecordExists(strWhereClause) Then
                             EnforceDelete = True
                             Dim rslt As IMethodResult = DeleteRecordsByFilterArguments(strWhereClause, False, True)

@@ -871,6 +871,7 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
                 For uncheckedIndex = 0 To unCheckedValues.Length - 1
                     Dim value As Object = CType(unCheckedValues(uncheckedIndex), Integer)
                     .ClearFilterParameters()
+                    .Id = value
                     If Me.RecordExists(valueArgs) Then
                         Me.EnforceDelete = True
                         Dim rtn As IMethodResult = Me.DeleteRecordsByFilterArguments(valueArgs, False, True)

@@ -703,6 +703,7 @@ Public Class PaymentAccountPaymentLine
                     For i = 0 To unCheckedValues.Length - 1
                         intId = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = intId
                         If RecordExists(fa) Then
                             Me.EnforceDelete = True
                             mr = Me.DeleteRecordsByFilterArguments(fa, False, True)

@@ -737,6 +737,7 @@ Public Class PaymentAccountSubsidy
 					For i As Integer = 0 To unCheckedValues.Length - 1
 						Dim value As Integer = CInt(unCheckedValues(i))
 						.ClearFilterParameters()
+						.Id = value
 						If RecordExists(DirectCast(filterArgs, IFilterArguments)) Then
 							' EnforceDelete is set on this instance and never reset here. It
 							' stays True for later deletes made through this object, including

@@ -539,6 +539,7 @@ Public Class PaymentGroup
                         Dim unCheckedValue As Integer
                         unCheckedValue = unCheckedValues(index)
                         .ClearFilterParameters()
+                        .Id = unCheckedValue
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim result As IMethodResult

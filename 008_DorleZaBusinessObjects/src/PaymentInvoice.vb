@@ -875,6 +875,7 @@ Public Property PaymentAdviceEmailed As Boolean
 			For j As Integer = 0 To unCheckedValues.Length - 1
 				Dim uncheckedValue As Integer = unCheckedValues(j)
 				.ClearFilterParameters()
+				.Id("=") = uncheckedValue
 				' DELETE SELECTION ---------------------------------------
 				If Me.RecordExists(filterArgs) Then
 					Me.EnforceDelete = True

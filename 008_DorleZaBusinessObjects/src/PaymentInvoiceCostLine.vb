@@ -1029,6 +1029,7 @@ Partial Public Class PaymentInvoiceCostLine
                         Dim newId As Integer
                         newId = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = newId
                         'Check database for existing record 
                         If Me.RecordExists(filterargs) Then
                             'Delete this record.

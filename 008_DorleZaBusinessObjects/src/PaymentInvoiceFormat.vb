@@ -463,6 +463,7 @@ Public Class PaymentInvoiceFormat
                         Dim recordId As Integer = CInt(unCheckedValues(i))
 
                         .ClearFilterParameters()
+                        .Id("=") = recordId
 
                         If RecordExists(db) Then
                             ' EnforceDelete is turned on before removing an unchecked item.

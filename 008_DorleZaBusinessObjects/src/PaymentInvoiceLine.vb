@@ -1311,6 +1311,7 @@ Public Class PaymentInvoiceLine
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim id As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = id
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays set on this object after the loop, so later
                             ' DeleteRecord calls skip the already-deleted shortcut.

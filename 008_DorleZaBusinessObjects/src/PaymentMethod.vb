@@ -710,6 +710,7 @@ Public Class PaymentMethod
                         ' Check if record already exists
                         Dim id As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = id
                         If RecordExists(CType(searchArgs, IFilterArguments)) Then
                             EnforceDelete = True
                             Dim methodResult As IMethodResult

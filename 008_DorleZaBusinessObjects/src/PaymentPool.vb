@@ -1150,6 +1150,7 @@ Public Class PaymentPool
           For i As Integer = 0 To unCheckedValues.Length - 1
             itemId = CInt(unCheckedValues(i))
             .ClearFilterParameters()
+            .Id("=") = itemId
             If Me.RecordExists(filterArgs) Then
               Me.EnforceDelete = True
               oMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

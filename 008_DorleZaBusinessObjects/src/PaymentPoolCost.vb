@@ -703,6 +703,7 @@ Imports Torvovia.Interfaces
                         Dim iValue As Integer
                         iValue = unCheckedValues(iValues)
                         .ClearFilterParameters()
+                        .Id("=") = iValue
                         If RecordExists(args) Then
                             EnforceDelete = True
                             Dim result2 As IMethodResult

@@ -412,6 +412,7 @@ Public Class PaymentPoolCostMode
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim childTableId As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = childTableId
                 If RecordExists(filterArgs) = True Then
                     Me.EnforceDelete = True
                     Dim result As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

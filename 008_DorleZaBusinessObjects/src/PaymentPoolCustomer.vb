@@ -489,6 +489,7 @@ Public Class PaymentPoolCustomer
 					For i As Integer = 0 To unCheckedValues.Length - 1
 						Dim unCheckedId As Integer = CInt(unCheckedValues(i))
 						.ClearFilterParameters()
+						.Id = unCheckedId
 						If Me.RecordExists(filterArgs) Then
 							' EnforceDelete is left True on this instance after the loop.
 							Me.EnforceDelete = True

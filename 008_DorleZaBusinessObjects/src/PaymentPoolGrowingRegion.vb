@@ -527,6 +527,7 @@ Public Class PaymentPoolGrowingRegion
 						intId = CInt(unCheckedValues(i))
 						' Remove each record where it exists.
 						.ClearFilterParameters()
+						.Id("=") = intId
 						If RecordExists(myFilterArguments) Then
 							EnforceDelete = True
 							Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(myFilterArguments, False, True)

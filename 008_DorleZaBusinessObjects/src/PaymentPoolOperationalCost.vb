@@ -555,6 +555,7 @@ Public Class PaymentPoolOperationalCost
             For intCount As Integer = 0 To unCheckedValues.Length - 1
                 intUnCheckedValue = CInt(unCheckedValues(intCount))
                 .ClearFilterParameters()
+                .Id = intUnCheckedValue
                 If RecordExists(datFilterArgs) Then
                     ' EnforceDelete is set on this instance and is not reset afterwards, so later
                     ' deletes through the same instance are also enforced.

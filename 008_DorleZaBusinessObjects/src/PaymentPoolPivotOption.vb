@@ -401,6 +401,7 @@ Public Class PaymentPoolPivotOption
                     For j As Integer = 0 To unCheckedValues.Length - 1
                         Dim rowVal As Integer = unCheckedValues(j)
                         .ClearFilterParameters()
+                        .Id("=") = rowVal
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -526,6 +526,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                         Dim uncheckedid = CInt(unCheckedValues(index))
 
                         .ClearFilterParameters()
+                        .Id("=") = uncheckedid
 
                         If Me.RecordExists(filterArguments) Then
                             ' EnforceDelete stays True on this instance after the loop. Later

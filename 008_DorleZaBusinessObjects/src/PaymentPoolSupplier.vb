@@ -653,6 +653,7 @@ Public Class PaymentPoolSupplier
             For i As Integer = 0 To unCheckedValues.Length - 1
                 removedId = CType(unCheckedValues(i), Integer)
                 .ClearFilterParameters()
+                .Id = removedId
                 If Me.RecordExists(filters) Then
                     EnforceDelete = True
                     Dim result As IMethodResult = DeleteRecordsByFilterArguments(filters, False, True)

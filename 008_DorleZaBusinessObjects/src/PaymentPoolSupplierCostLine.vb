@@ -845,6 +845,7 @@ Public Class PaymentPoolSupplierCostLine
             For j As Integer = 0 To unCheckedValues.Length - 1
                 Dim idPattern As Integer = CInt(unCheckedValues(j))
                 .ClearFilterParameters()
+                .Id("=") = idPattern
 
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True

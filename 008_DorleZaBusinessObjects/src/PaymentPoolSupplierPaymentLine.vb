@@ -928,6 +928,7 @@ Public Class PaymentPoolSupplierPaymentLine
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim childKey As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = childKey
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays True after this method returns. It then
                             ' affects later DeleteRecord calls and the DeleteRecordsBy...

@@ -695,6 +695,7 @@ Public Property PaymentRunNumber() As String
 		For i As Integer = 0 To unCheckedValues.Length - 1
 			Dim valueId As Integer = CType(unCheckedValues(i), Integer)
 			.ClearFilterParameters()
+			.Id = valueId
 			If RecordExists(filterArgs) Then
 				EnforceDelete = True
 				oMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

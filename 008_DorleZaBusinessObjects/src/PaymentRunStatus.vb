@@ -507,6 +507,7 @@ Public Class PaymentRunStatus
                     For i = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = unCheckedId
                         If RecordExists(filterArgs) Then
                             'If the uncheccked row exists proceed to delete them.
                             Me.EnforceDelete = True

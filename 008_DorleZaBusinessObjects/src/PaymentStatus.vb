@@ -834,6 +834,7 @@ Public Overrides Property ConcurTimeStamp() As Byte()
           For i As Integer = 0 To unCheckedValues.Length - 1
             Dim unCheckedId As Integer = CInt(unCheckedValues(i))
             .ClearFilterParameters()
+            .Id = unCheckedId
             If RecordExists(filterArgs) Then
               ' delete it from the list table as is is an unchecked item which exists and needs deleting
               ' force an enforced delete of potential child records

@@ -658,6 +658,7 @@ RadPropertyKey(TABLE_NAME,
                         Dim unCheckedId As Integer = CType(unCheckedValues(intNdx), Integer)
 
                         .ClearFilterParameters()
+                        .Id = unCheckedId
 
                         If RecordExists(filterArgs) Then
                             ' Criteria used to find existing ChildId is identical to the 

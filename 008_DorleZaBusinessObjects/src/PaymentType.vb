@@ -490,6 +490,7 @@ Public Class PaymentType
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim value As Integer = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id("=") = value
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             result = DeleteRecordsByFilterArguments(filterArgs, False, True)

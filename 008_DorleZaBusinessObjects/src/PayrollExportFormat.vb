@@ -496,6 +496,7 @@ Public Class PayrollExportFormat
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim selectedid = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = selectedid
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             result = DeleteRecordsByFilterArguments(filterArgs, False, True)

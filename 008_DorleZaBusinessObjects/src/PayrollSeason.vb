@@ -466,6 +466,7 @@ Public Class PayrollSeason
           For i As Integer = 0 To unCheckedValues.Length - 1
             Dim unCheckedId As Integer = CInt(unCheckedValues(i))
             .ClearFilterParameters()
+            .Id("=") = unCheckedId
             If RecordExists(filterArgs) Then
               EnforceDelete = True
               Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -661,6 +661,7 @@ Public Class PendingPurchaseOrderLines  ' zalberex(1105)
                     For ndx = 0 To unCheckedValues.Length - 1
                         Dim childId As Integer = CInt(unCheckedValues(ndx))
                         .ClearFilterParameters()
+                        .Id("=") = childId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays True after this method returns. Later
                             ' DeleteRecord calls on this object therefore skip the DeletedDate

@@ -486,6 +486,7 @@ Public Class PickGang
           For i As Integer = 0 To unCheckedValues.Length - 1
             uncheckedId = CInt(unCheckedValues(i))
             .ClearFilterParameters()
+            .Id("=") = uncheckedId
             If RecordExists(fArgs) Then
               Me.EnforceDelete = True
               Dim rslt2 As IMethodResult = Me.DeleteRecordsByFilterArguments(fArgs, False, True)

@@ -475,6 +475,7 @@ Public Class PickRate
       For j As Integer = 0 To unCheckedValues.Length - 1
         Dim unCheckedId As Integer = CType(unCheckedValues(j), Integer)
         .ClearFilterParameters()
+        .Id = unCheckedId
         '
         'Test if the record already exists
         If Not Me.RecordExists(filterArgs) Then Continue For

@@ -412,6 +412,7 @@ Public Class PickType
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim recId As Integer = unCheckedValues(i)
                 .ClearFilterParameters()
+                .Id = recId
                 If Me.RecordExists(args) = True Then
                     ' EnforceDelete stays True on this instance after the loop. Later
                     ' DeleteRecord calls on it therefore skip the already-deleted shortcut.

@@ -526,6 +526,7 @@ Public Class PickerGroup
                     For i = 0 To unCheckedValues.Length - 1
                         Dim unCheckedValue As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = unCheckedValue
                         If RecordExists(filterArguments) Then
                             EnforceDelete = True
                             deleteRecordsResult = DeleteRecordsByFilterArguments(filterArguments, False, True)

@@ -1226,6 +1226,7 @@ Imports DorleZa.Utils
                 selectedId = CType(unCheckedValues(nLoopCounter), Int32)
 
                 .ClearFilterParameters()
+                .Id = selectedId
 
                 If Me.RecordExists(oFilterArgs) Then
 

@@ -1691,6 +1691,7 @@ Public Class PlantingMarket
             Dim uncheckedId As Integer = CInt(unCheckedValues(i))
 
             .ClearFilterParameters()
+            .Id("=") = uncheckedId
 
             If RecordExists(filterArgs) Then
               ' EnforceDelete stays True on this instance after the loop. Later DeleteRecord and

@@ -540,6 +540,7 @@ Public Class PlantingStatus
                 Dim childId As Integer = CType(unCheckedValues(i), Integer)
                 'Set filters to test if record exists
                 .ClearFilterParameters()
+                .Id("=") = childId
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim deleteStatus = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -590,6 +590,7 @@ Public Overrides Property ConcurTimeStamp As Byte()
                     For i = 0 To unCheckedValues.Length - 1
                         Dim childId As Integer = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id("=") = childId
                         If RecordExists(objFilterArgs) = True Then
                             ' EnforceDelete stays set on this object after the loop. Later
                             ' DeleteRecord calls on the same instance therefore also bypass the

@@ -651,6 +651,7 @@ Partial Public Class Port
                     For idx As Integer = 0 To unCheckedValues.Length - 1
                         childValue = CType(unCheckedValues(idx), Integer)
                         .ClearFilterParameters()
+                        .Id = childValue
 
 
                         If RecordExists(recArgs) Then

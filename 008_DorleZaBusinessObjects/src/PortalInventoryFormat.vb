@@ -529,6 +529,7 @@ Public Class PortalInventoryFormat
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim childId As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = childId
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

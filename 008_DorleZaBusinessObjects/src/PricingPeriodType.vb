@@ -497,6 +497,7 @@ Public Class PricingPeriodType
             For i = 0 To unCheckedValues.Length - 1
                 childId = unCheckedValues(i)
                 .ClearFilterParameters()
+                .Id = childId
                 If RecordExists(arguments) Then
                     EnforceDelete = True
                     result = DeleteRecordsByFilterArguments(arguments, False, True)

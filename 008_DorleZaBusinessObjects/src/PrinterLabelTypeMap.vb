@@ -486,6 +486,7 @@ Imports Torvovia.Core
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim childPrimaryKeyValue As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = childPrimaryKeyValue
                         If Me.RecordExists(args) Then
                             Me.EnforceDelete = True ' Need to set EnforceDelete argument
                             Dim deleteResult As IMethodResult = Me.DeleteRecordsByFilterArguments(args, False, True)

@@ -601,6 +601,7 @@ Public Class PrinterPalletCardFormatMap
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim intId As Integer = CType(unCheckedValues(i), Integer)
                 .ClearFilterParameters()
+                .Id("=") = intId
                 If RecordExists(filterArgs) Then
                     ' EnforceDelete is never reset in this class, so after this loop later
                     ' DeleteRecord and GetDeleteFilterArguments calls on this instance also run as

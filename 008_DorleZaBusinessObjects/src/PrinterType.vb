@@ -695,6 +695,7 @@ Public Class PrinterType
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim iChildId As Integer = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id = iChildId
 
                         If Me.RecordExists(args) Then
                             ' EnforceDelete stays True on this object after the loop, so later

@@ -499,6 +499,7 @@ Public Class PrintingAreaCustomDisplayMode
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim ID As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = ID
                         If RecordExists(args) = True Then
                             MyBase.EnforceDelete = True
                             Dim r As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)

@@ -457,6 +457,7 @@ Public Class PrintingAreaDisplayMode
                 For idx = 0 To unCheckedValues.Length - 1
                     unCheckedId = CInt(unCheckedValues(idx))
                     args.ClearFilterParameters()
+                    args.Id("=") = unCheckedId
                     If RecordExists(args) Then
                         EnforceDelete = True
                         Dim res As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)

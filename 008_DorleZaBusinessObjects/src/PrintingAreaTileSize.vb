@@ -739,6 +739,7 @@ Public Class PrintingAreaTileSize
       For i = 0 To unCheckedValues.Length - 1
         Dim unCheckedValue As Integer = CInt(unCheckedValues(i))
         .ClearFilterParameters()
+        .Id("=") = unCheckedValue
         If RecordExists(args) Then
           Me.EnforceDelete = True
           mr = DeleteRecordsByFilterArguments(args, False, True)

@@ -499,6 +499,7 @@ Public Class PrintingStation
       For i As Integer = 0 To unCheckedValues.Length - 1
         Dim unChkId As Integer = CType(unCheckedValues(i), Integer)
         .ClearFilterParameters()
+        .Id("=") = unChkId
         'Check if record exists
         If RecordExists(filterArgs) Then
           EnforceDelete = True

@@ -862,6 +862,7 @@ Public Class PrintingStationArea
             For i As Integer = 0 To unCheckedValues.Length - 1
                 iValue = unCheckedValues(i)
                 .ClearFilterParameters()
+                .Id = iValue
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim result = DeleteRecordsByFilterArguments(filterArgs, False, True)

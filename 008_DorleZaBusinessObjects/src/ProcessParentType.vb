@@ -417,6 +417,7 @@ Public Class ProcessParentType
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim currentCheckedValue As Integer = CType(unCheckedValues(i), Integer)
                 .ClearFilterParameters()
+                .Id("=") = currentCheckedValue
                 If Me.RecordExists(filterArgs) Then
                     Me.EnforceDelete = True
                     Dim outcome As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

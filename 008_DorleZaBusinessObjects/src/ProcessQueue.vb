@@ -795,6 +795,7 @@ Imports Torvovia.Interfaces
             For idx As Integer = 0 To unCheckedValues.Length - 1
                 Dim unCheckedId As Integer = CType(unCheckedValues(idx), Integer)
                 .ClearFilterParameters()
+                .Id = unCheckedId
                 If Me.RecordExists(filterArgs) Then
                     'The record does exist so delete it
                     Me.EnforceDelete = True

@@ -399,6 +399,7 @@ Partial Public Class ProcessStatus
       For i As Integer = 0 To unCheckedValues.Length - 1
         Dim unCheckedId As Integer = CType(unCheckedValues(i), Integer)
         .ClearFilterParameters()
+        .Id("=") = unCheckedId
 
         If RecordExists(filterArgs) Then
           EnforceDelete = True

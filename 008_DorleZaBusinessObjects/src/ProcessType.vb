@@ -539,6 +539,7 @@ Public Class ProcessType
             For index As Integer = 0 To unCheckedValues.Length - 1
                 unCheckedValue = CInt(unCheckedValues(index))
                 .ClearFilterParameters()
+                .Id = unCheckedValue
                 If RecordExists(filterArguments) = True Then
                     ' EnforceDelete stays True on this instance after the loop, so later
                     ' DeleteRecord calls on it skip the already-deleted shortcut.

@@ -305,6 +305,7 @@ Imports DorleZa.Interfaces
 					For i As Integer = 0 To unCheckedValues.Length - 1
 						Dim childKey As Integer = CInt(unCheckedValues(i))
 						.ClearFilterParameters()
+						.Id("=") = childKey
 						If RecordExists(fa) Then
 							EnforceDelete = True
 							Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(fa, False, True)

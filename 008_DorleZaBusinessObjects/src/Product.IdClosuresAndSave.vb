@@ -513,6 +513,7 @@ Partial Public Class Product
                     For i As Int32 = 0 To unCheckedValues.Length - 1
                         iValue = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id = iValue
 
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True

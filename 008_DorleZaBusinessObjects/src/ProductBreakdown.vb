@@ -498,6 +498,7 @@ Public Class ProductBreakdown
                    For x = 0 To unCheckedValues.Length - 1
                        myUnCheckedValue = CInt(unCheckedValues(x)) ' do not want to perform anything in the with block which relates to the argument values passed in
                        .ClearFilterParameters()
+                       .Id("=") = myUnCheckedValue
                        If Me.RecordExists(filterArgs) Then
                            EnforceDelete = True
                            Dim oResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -386,6 +386,7 @@ Public Class ProductCodeAttribute
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim idx As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = idx
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -699,6 +699,7 @@ Public Class ProductCodeFieldType
                         Dim childId As Integer = CInt(unCheckedValues(i))
 
                         .ClearFilterParameters()
+                        .Id = childId
 
                         If RecordExists(filterargs) Then
                             Me.EnforceDelete = True

@@ -734,6 +734,7 @@ Partial Public Class ProductCodeMask
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim nChildId As Integer = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id = nChildId
                         ' If exists then delete it.
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True

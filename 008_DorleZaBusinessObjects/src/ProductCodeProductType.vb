@@ -408,6 +408,7 @@ Public Class ProductCodeProductType
                For x = 0 To unCheckedValues.Length - 1
                    Dim unCheckedValue As Integer = CInt(unCheckedValues(x))
                    .ClearFilterParameters()
+                   .Id("=") = unCheckedValue
                    If Me.RecordExists(filterArgs) = True Then
                        Me.EnforceDelete = True
                        result = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -605,6 +605,7 @@ Public Class ProductColour
                     For intIndex = 0 To unCheckedValues.Length - 1
                         Dim intUncheckedId As Integer = CType(unCheckedValues(intIndex), Integer)
                         .ClearFilterParameters()
+                        .Id = intUncheckedId
 
                         If RecordExists(filterArgs) Then
                             'Delete

@@ -462,6 +462,7 @@ Public Class ProductGeneration
             For Indx As Integer = 0 To unCheckedValues.Length - 1
                 newId = CInt(unCheckedValues(Indx))
                 .ClearFilterParameters()
+                .Id("=") = newId
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True ' This deletes immeadiately even if the delete date has not yet arrived.
                     Dim result = DeleteRecordsByFilterArguments(filterArgs, False, True)

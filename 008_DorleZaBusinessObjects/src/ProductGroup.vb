@@ -499,6 +499,7 @@ Imports DorleZa.Interfaces
                         Dim keyLet As Object = CInt(unCheckedValues(i))
 
                         .ClearFilterParameters()
+                        .Id("=") = keyLet
                         If RecordExists(fa) = True Then
                             EnforceDelete = True
                             Dim mr As IMethodResult = DeleteRecordsByFilterArguments(fa, False, True) 'RaiseEvents = False, IgnoreWarnings = True

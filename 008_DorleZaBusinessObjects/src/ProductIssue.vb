@@ -1007,6 +1007,7 @@ Public Class ProductIssue
                         idToCheck = unCheckedValues(Index)
                         'Delete any unselected checks.
                         .ClearFilterParameters()
+                        .Id("=") = idToCheck
 
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays True on this object after the loop. Later

@@ -902,6 +902,7 @@ Imports System.Runtime.Serialization
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim uncheckedVal As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = uncheckedVal
                         If Me.RecordExists(filterArgs) = True Then
                             EnforceDelete = True
                             Dim res As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

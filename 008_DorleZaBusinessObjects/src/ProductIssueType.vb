@@ -558,6 +558,7 @@ Imports System.Runtime.Serialization
           For i As Integer = 0 To unCheckedValues.Length - 1
             productIssueTypeId = CInt(unCheckedValues(i))
             .ClearFilterParameters()
+            .Id = productIssueTypeId
             If RecordExists(filterArgs) Then
               ' Remove record
               Me.EnforceDelete = True ' Added, to allow removal from linker

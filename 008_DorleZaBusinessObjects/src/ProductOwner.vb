@@ -680,6 +680,7 @@ Public Class ProductOwner
                     For checkedValueIndex As Integer = 0 To unCheckedValues.Length - 1
                         Dim _productOwnerId As Integer = CInt(unCheckedValues(checkedValueIndex))
                         .ClearFilterParameters()
+                        .Id = _productOwnerId
                         If RecordExists(filterArgs) Then
                             MyBase.EnforceDelete = True
                             Dim resResultReject As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -687,6 +687,7 @@ Public Class ProductPricingDate
                         Dim intValue As Integer = CInt(unCheckedValues(i))
                         ''Delete each record which you cannot find in the list above
                         .ClearFilterParameters()
+                        .Id = intValue
                         If RecordExists(datFilterArgs) Then
                             ' EnforceDelete stays True on this instance after the loop and affects
                             ' later DeleteRecord calls on it.

@@ -608,6 +608,7 @@ Public Class ProductRelationType
             For x As Integer = 0 To unCheckedValues.Length - 1
                 Dim value As Integer = unCheckedValues(x)
                 .ClearFilterParameters()
+                .Id("=") = value
                 If RecordExists(filterArguments) Then
                     ' We need to DELETE
                     ' --------------

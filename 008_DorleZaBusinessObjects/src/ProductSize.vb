@@ -1038,6 +1038,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
                         Dim checkedProductSizeId As Integer = CType(unCheckedValues(x), Integer)
                         .ClearFilterParameters()
+                        .Id = checkedProductSizeId
 
                         If RecordExists(filterArgs) Then
 

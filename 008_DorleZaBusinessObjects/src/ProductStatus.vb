@@ -478,6 +478,7 @@ Public Class ProductStatus : Inherits BaseBusinessClass
             For i As Integer = 0 To unCheckedValues.Length - 1
                 intVal = CType(unCheckedValues(i), Integer)
                 .ClearFilterParameters()
+                .Id = intVal
                 If Me.RecordExists(filterArgs) Then
                     Me.EnforceDelete = True
                     Dim res = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

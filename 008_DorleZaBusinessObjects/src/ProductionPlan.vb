@@ -773,6 +773,7 @@ Public Class ProductionPlan
             For i = 0 To unCheckedValues.Length - 1
                 Dim itemId = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = itemId
                 If RecordExists(f) Then
                     EnforceDelete = True
                     Dim result As IMethodResult = DeleteRecordsByFilterArguments(f, False, True)

@@ -769,6 +769,7 @@ Partial Public Class ProductionPlanTemplate
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim newObjectID As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = newObjectID
                         If Me.RecordExists(filterArgs) = True Then
                             ' Delete item
                             Me.EnforceDelete = True

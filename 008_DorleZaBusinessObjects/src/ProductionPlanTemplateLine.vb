@@ -517,6 +517,7 @@ Public Class ProductionPlanTemplateLine : Inherits BaseBusinessClass
                     For idx As Integer = 0 To unCheckedValues.Length - 1
                         Dim intChildId As Integer = unCheckedValues(idx)
                         .ClearFilterParameters()
+                        .Id("=") = intChildId
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             Dim methodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -654,6 +654,7 @@ Public Overrides Property ConcurTimeStamp() As Byte()
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id = unCheckedId
                         If RecordExists(fea) Then
                             EnforceDelete = True
                             Dim deleteResult As IMethodResult = Me.DeleteRecordsByFilterArguments(fea, False, True)

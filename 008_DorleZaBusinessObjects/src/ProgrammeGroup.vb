@@ -554,6 +554,7 @@ Public Class ProgrammeGroup
             For index = 0 To unCheckedValues.Length - 1
                 Dim id2 As Integer = CInt(unCheckedValues(index))
                 .ClearFilterParameters()
+                .Id("=") = id2
                 If Me.RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -479,6 +479,7 @@ Partial	 Public Class Promotion
                     For intIdx = 0 To CInt(unCheckedValues.Length - 1)
                         Dim iId As Integer = unCheckedValues(intIdx)
                         .ClearFilterParameters()
+                        .Id("=") = iId
                         If RecordExists(args) = True Then
                             Me.EnforceDelete = True
                             Dim oResult As Torvovia.Interfaces.IMethodResult = DeleteRecordsByFilterArguments(args, False, True)

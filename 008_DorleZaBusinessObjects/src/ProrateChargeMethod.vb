@@ -587,6 +587,7 @@ Public Class ProrateChargeMethod
             For pointer As Integer = 0 To unCheckedValues.Length - 1
                 value = unCheckedValues(pointer)
                 .ClearFilterParameters()
+                .Id = value
                 If RecordExists(args) = True Then
                     EnforceDelete = True
                     Dim result As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)

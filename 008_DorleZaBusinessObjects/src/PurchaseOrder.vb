@@ -1032,6 +1032,7 @@ Public Class PurchaseOrder
                         Dim unCheckedId As Integer = CInt(unCheckedValues(i))
 
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedId
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim res As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -596,6 +596,7 @@ Public Class PurchaseOrderGroup
       For memberIndex As Integer = 0 To unCheckedValues.Length - 1
         memberId = CInt(unCheckedValues(memberIndex))
         .ClearFilterParameters()
+        .Id("=") = memberId
 
         If RecordExists(filterargs) = True Then
           EnforceDelete = True

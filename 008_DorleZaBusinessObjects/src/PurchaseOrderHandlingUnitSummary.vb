@@ -495,6 +495,7 @@ Public Class PurchaseOrderHandlingUnitSummary : Inherits BaseBusinessClass
 			Dim uncheckedId As Integer = CInt(unCheckedValues(i))
 			With fa
 				.ClearFilterParameters()
+				.Id("=") = uncheckedId
 				If RecordExists(fa) Then
 					' EnforceDelete is set on this instance and stays set after this method
 					' returns.

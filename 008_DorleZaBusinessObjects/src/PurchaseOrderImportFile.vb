@@ -620,6 +620,7 @@ Public Class PurchaseOrderImportFile
                     For ctr As Integer = 0 To unCheckedValues.Length - 1
                         param = CInt(unCheckedValues(ctr)) 'optionalArgument "field name" of child field to be filtered
                         .ClearFilterParameters()
+                        .Id("=") = param
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             result = DeleteRecordsByFilterArguments(filterArgs, False, True)

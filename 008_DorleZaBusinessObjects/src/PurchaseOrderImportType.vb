@@ -456,6 +456,7 @@ Public Class PurchaseOrderImportType
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim val As Integer = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id("=") = val
 
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True

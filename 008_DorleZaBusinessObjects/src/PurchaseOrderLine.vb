@@ -910,6 +910,7 @@ Public Class PurchaseOrderLine
 					For i As Integer = 0 To unCheckedValues.Length - 1
 						UnChecked_value = CInt(unCheckedValues(i))
 						.ClearFilterParameters()
+						.Id = UnChecked_value
 						If RecordExists(filterArgs) Then
 							EnforceDelete = True
 							Dim result = DeleteRecordsByFilterArguments(filterArgs, False, True)

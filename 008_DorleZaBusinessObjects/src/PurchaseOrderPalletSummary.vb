@@ -654,6 +654,7 @@ Public Class PurchaseOrderPalletSummary
           For intIndex = 0 To CInt(unCheckedValues.Length - 1)
             myId = CInt(unCheckedValues(intIndex))
             .ClearFilterParameters()
+            .Id = myId
             If RecordExists(filterx) = True Then
               ' EnforceDelete stays True on this instance after the loop, so later deletes through
               ' the same object are enforced as well.

@@ -534,6 +534,7 @@ Public Class PurchaseOrderPaymentGroup
             For intIndex As Integer = 0 To unCheckedValues.Length - 1
                 Dim iValue As Integer = CInt(unCheckedValues(intIndex))
                 .ClearFilterParameters()
+                .Id = iValue
 
                 If RecordExists(filterArgs) = True Then
                     Me.EnforceDelete = True

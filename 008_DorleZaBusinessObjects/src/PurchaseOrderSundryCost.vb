@@ -721,6 +721,7 @@ Public Class PurchaseOrderSundryCost
                         Dim unCheckedId As Integer
                         unCheckedId = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = unCheckedId
 
                         'if exists remove record
                         If RecordExists(filterArgs) Then

@@ -479,6 +479,7 @@ Public Class PurchaseOrderSundryCostProduct
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim uncheckedId As Integer = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id = uncheckedId
                         If RecordExists(PurchaseOrderSundryCostProduct) Then
                             EnforceDelete = True
                             Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(PurchaseOrderSundryCostProduct, False, True)

@@ -613,6 +613,7 @@ Public Class ReasonForLoss
             For c1 = 0 To unCheckedValues.Length - 1
                 Dim childId As Integer = CInt(unCheckedValues(c1))
                 .ClearFilterParameters()
+                .Id = childId
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim methRes As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -512,6 +512,7 @@ Public Class ReworkPackrunTemplate
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim childValue As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = childValue
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             result = DeleteRecordsByFilterArguments(filterArgs, False, True)

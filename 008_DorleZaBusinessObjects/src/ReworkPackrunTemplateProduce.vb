@@ -545,6 +545,7 @@ Select Case mSysArgs.ClientType
                 For i = 0 To unCheckedValues.Length - 1
                     Dim _Id As Integer = unCheckedValues(i)
                     .ClearFilterParameters()
+                    .Id("=") = _Id
                     ' Check if record on DB, if so we have to delete it
                     If RecordExists(_filterArgs) Then
                         ' EnforceDelete stays True on this instance after the loop, so later

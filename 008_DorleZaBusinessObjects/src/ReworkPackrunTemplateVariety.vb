@@ -811,6 +811,7 @@ Public Class ReworkPackrunTemplateVariety
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim lngListId As Integer = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id("=") = lngListId
                         If RecordExists(mFilterArgs) Then
                             EnforceDelete = True
                             Dim result As IMethodResult = DeleteRecordsByFilterArguments(mFilterArgs, False, True)

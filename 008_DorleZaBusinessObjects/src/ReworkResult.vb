@@ -522,6 +522,7 @@ Public Class ReworkResult : Inherits BaseBusinessClass
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim idToCheck As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = idToCheck
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim deleteResults As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

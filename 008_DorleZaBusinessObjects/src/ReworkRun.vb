@@ -732,6 +732,7 @@ Public Class ReworkRun
                         unChValue = unCheckedValues(i)
                         'Delete if it exists already
                         .ClearFilterParameters()
+                        .Id = unChValue
                         If RecordExists(searchArgs) Then
                             EnforceDelete = True
                             Dim dR As IMethodResult = DeleteRecordsByFilterArguments(searchArgs, False, True)

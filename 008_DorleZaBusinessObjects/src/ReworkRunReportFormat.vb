@@ -625,6 +625,7 @@ Public Class ReworkRunReportFormat : Inherits BaseBusinessClass
             For i As Integer = 0 To unCheckedValues.Length - 1 Step 1
                 Dim detailVariantId As Integer = CType(unCheckedValues(i), Integer)
                 .ClearFilterParameters()
+                .Id("=") = detailVariantId
 
                 If RecordExists(filterArgs) Then
                     ' EnforceDelete stays True on this instance after the loop and affects later

@@ -561,6 +561,7 @@ Public Class SalesBoardLayout
                 '* use the parameter args to perform the SQL Functions as usual.
                 Dim unCheckedId As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = unCheckedId
                 If RecordExists(filterArgs) Then
                     '* Enforced
                     EnforceDelete = True

@@ -608,6 +608,7 @@ Public Class SalesInvoice
                     For n As Integer = 0 To unCheckedValues.Length - 1
                         Dim myChildId As Integer = CInt(unCheckedValues(n))
                         .ClearFilterParameters()
+                        .Id = myChildId
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True 'Force the deletion of the record regardless of record keeping methodology
                             Dim rtnX As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

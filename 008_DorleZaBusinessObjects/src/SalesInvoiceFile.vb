@@ -597,6 +597,7 @@ Public Class SalesInvoiceFile
                     For c As Integer = 0 To unCheckedValues.Length - 1
                         recordId = CInt(unCheckedValues(c))
                         .ClearFilterParameters()
+                        .Id("=") = recordId
                         If Me.RecordExists(filterargs) Then
                             ' EnforceDelete stays True on this object after the loop, so it
                             ' also applies to later deletes made through this instance.

@@ -407,6 +407,7 @@ Public Class SalesInvoiceFileImportFormat
             For i = 0 To unCheckedValues.Length - 1
                 val = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = val
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True ' Don't think this is required but both tables are lookup tables.
                     Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

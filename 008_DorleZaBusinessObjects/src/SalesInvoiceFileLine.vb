@@ -680,6 +680,7 @@ Public Class SalesInvoiceFileLine
                     For i = 0 To unCheckedValues.Length - 1
                         Dim myValue As Integer = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id("=") = myValue
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             Result = DeleteRecordsByFilterArguments(filterArgs, False, True)

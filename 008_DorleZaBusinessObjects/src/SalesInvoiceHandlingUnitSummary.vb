@@ -638,6 +638,7 @@ Imports Torvovia.Interfaces
                     For i = 0 To unCheckedValues.Length - 1
                         myId = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id = myId
                         If RecordExists(filterArgs) = True Then
                             ' EnforceDelete stays set on this object after the method returns, so
                             ' later DeleteRecord calls on the same instance also skip the

@@ -661,6 +661,7 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
 			'in the join table
 			Dim intChildId As Integer = CInt(unCheckedValues(i))
 			.ClearFilterParameters()
+			.Id("=") = intChildId
 
 			If RecordExists(filtargs) Then
 				EnforceDelete = True

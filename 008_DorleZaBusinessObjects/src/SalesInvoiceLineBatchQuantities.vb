@@ -608,6 +608,7 @@ Public Class SalesInvoiceLineBatchQuantities
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim iValue As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = iValue
 
                         If Me.RecordExists(iFilterArgs) Then
                             Me.EnforceDelete = True

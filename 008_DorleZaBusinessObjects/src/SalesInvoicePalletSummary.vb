@@ -584,6 +584,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                         Dim objectIdNo As Integer = CType(unCheckedValues(j), Integer)
 
                         .ClearFilterParameters()
+                        .Id = objectIdNo
                         If RecordExists(myFilterArgs) Then
                             EnforceDelete = True
                             Dim result As IMethodResult = DeleteRecordsByFilterArguments(myFilterArgs, False, True)

@@ -754,6 +754,7 @@ Public Class SalesModifier
                     For l As Integer = 0 To unCheckedValues.Length - 1
                         Dim value As Integer = CInt(unCheckedValues(l))
                         .ClearFilterParameters()
+                        .Id("=") = value
                         If RecordExists(args) Then
 
                             ' EnforceDelete stays True on this instance after the loop.

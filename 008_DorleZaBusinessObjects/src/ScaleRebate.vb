@@ -692,6 +692,7 @@ Public Class ScaleRebate : Inherits BaseBusinessClass
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim uncheckedId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = uncheckedId
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -474,6 +474,7 @@ Public Class ScaleRebateRates
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim unCheckedId As Integer = CType(unCheckedValues(i), Integer)
                 .ClearFilterParameters()
+                .Id("=") = unCheckedId
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

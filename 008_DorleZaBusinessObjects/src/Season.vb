@@ -671,6 +671,7 @@ Public Class Season
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         intVal = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id = intVal
 
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True

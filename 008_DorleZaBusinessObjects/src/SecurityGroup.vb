@@ -827,6 +827,7 @@ Public Class SecurityGroup
             For iCount = 0 To unCheckedValues.Length - 1
                 Dim iValue As Integer = CInt(unCheckedValues(iCount))
                 .ClearFilterParameters()
+                .Id = iValue
                 If Me.RecordExists(fa) Then
                     Me.EnforceDelete = True
                     Dim rr As IMethodResult = Me.DeleteRecordsByFilterArguments(fa, False, True)

@@ -571,6 +571,7 @@ Partial Public Class SecurityGroupFunctionalityObject
             For i = 0 To unCheckedValues.Length - 1
                 Dim recordId As Integer = unCheckedValues(i)
                 .ClearFilterParameters()
+                .Id("=") = recordId
 
                 ' Only delete the record if it exists
                 If RecordExists(filterArgs) = True Then

@@ -583,6 +583,7 @@ Partial Public Class SecurityStorage
                     For i = 0 To unCheckedValues.Length - 1
                         Dim t As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = t
 
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True

@@ -1030,6 +1030,7 @@ Public Class SeedBatch
             For i = 0 To unCheckedValues.Length - 1
                 Dim newId = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id = newId
                 If RecordExists(filter) Then
                     Me.EnforceDelete = True
                     Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(filter, False, True)

@@ -598,6 +598,7 @@ Public Class SeedYields
 					For i As Integer = 0 To unCheckedValues.Length - 1
 						Dim id As Integer = CInt(unCheckedValues(i))
 						.ClearFilterParameters()
+						.Id("=") = id
 						If RecordExists(filterArgs) Then
 							EnforceDelete = True
 							Dim delRes As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -1165,6 +1165,7 @@ Public Class ServiceInvoice
 			For i As Integer = 0 To unCheckedValues.Length - 1
 				myCheckedValue = CInt(unCheckedValues(i))
 				.ClearFilterParameters()
+				.Id = myCheckedValue
 				If RecordExists(dfFilterArgs) Then
 					EnforceDelete = True
 					Dim methodResult As IMethodResult = DeleteRecordsByFilterArguments(dfFilterArgs, False, True)

@@ -744,6 +744,7 @@ Imports System.Data.SqlClient
           For i As Integer = 0 To unCheckedValues.Length - 1
             Dim iUnCheckedId As Integer = CInt(unCheckedValues(i))
             .ClearFilterParameters()
+            .Id("=") = iUnCheckedId
             If RecordExists(filterArgs) Then
               EnforceDelete = True
               Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -672,6 +672,7 @@ Dim value As Integer = unCheckedValues(i)
 
 With filterArgs
 .ClearFilterParameters()
+.Id("=") = value
 
 If RecordExists(filterArgs) Then
 	EnforceDelete = True

@@ -495,6 +495,7 @@ Public Class ServiceInvoiceServiceTypePackrunType
             For n As Integer = 0 To unCheckedValues.Length - 1
                 value = unCheckedValues(n)
                 .ClearFilterParameters()
+                .Id("=") = value
 
                 If Me.RecordExists(args) = False Then
                     Continue For

@@ -489,6 +489,7 @@ Public Class ServiceInvoiceServiceTypePoorQualityLine
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         rowValue = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = rowValue
                         If RecordExists(fltArg) Then
                             Me.EnforceDelete = True
                             Dim result As IMethodResult = Me.DeleteRecordsByFilterArguments(fltArg, False, True)

@@ -482,6 +482,7 @@ Public Class ServiceInvoiceStatus
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim uKey As Integer = unCheckedValues(i)
                 .ClearFilterParameters()
+                .Id = uKey
                 'business logic here if necessary
                 If Me.RecordExists(filterArgs) Then
                     Me.EnforceDelete = True

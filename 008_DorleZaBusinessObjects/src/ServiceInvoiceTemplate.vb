@@ -770,6 +770,7 @@ Imports System.Data.Common
             For counter As Integer = 0 To unCheckedValues.Length - 1
                 Dim currentKey As Integer = CType(unCheckedValues(counter), Integer)
                 .ClearFilterParameters()
+                .Id("=") = currentKey
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     result2 = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -810,6 +810,7 @@ Public Class ServiceInvoiceTemplateLine
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim serviceInvoiceTemplateLineId As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id = serviceInvoiceTemplateLineId
                 If Me.RecordExists(filterArgs) Then
                     Me.EnforceDelete = True
                     result = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -448,6 +448,7 @@ Imports System.ComponentModel
 					For i = 0 To unCheckedValues.Length - 1
 						Dim id = CInt(unCheckedValues(i))
 						.ClearFilterParameters()
+						.Id("=") = id
 						If RecordExists(filterArgs) Then
 							' EnforceDelete stays True on this instance after the loop. Later
 							' DeleteRecord calls on the same object skip the already-deleted

@@ -752,6 +752,7 @@ Public Class ServiceInvoiceType
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim foreignIdValue As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = foreignIdValue
                         If RecordExists(datChild) = True Then
                             Me.EnforceDelete = True
                             Dim myResult As IMethodResult = DeleteRecordsByFilterArguments(datChild, False, True)

@@ -565,6 +565,7 @@ Public Class ShiftType
         For i As Integer = 0 To unCheckedValues.Length - 1
             Dim childId As Integer = CInt(unCheckedValues(i))
             f.ClearFilterParameters()
+            f.Id = childId
 
             If RecordExists(f) Then
                 EnforceDelete = True

@@ -496,6 +496,7 @@ Partial Public Class ShipmentType
                     For counter As Integer = 0 To unCheckedValues.Length - 1
                         Dim childKey As Integer = CInt(unCheckedValues(counter))
                         .ClearFilterParameters()
+                        .Id("=") = childKey
 
                         If RecordExists(filterArgs) Then
                             ' Delete as it no longer exists i.e. 'checked' removed as unchecked

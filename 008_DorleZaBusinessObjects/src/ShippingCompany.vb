@@ -728,6 +728,7 @@ Public Class ShippingCompany
                         Dim uncheckedId = CInt(unCheckedValues(i))
 
                         .ClearFilterParameters()
+                        .Id = uncheckedId
                         If Me.RecordExists(myFilter) Then
                             '// Record Exists so lets delete it.
                             Me.EnforceDelete = True

@@ -629,6 +629,7 @@ Public Class ShippingContainer
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim newId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = newId
                         If RecordExists(fArgs) Then
                             'Need to delete this record
                             EnforceDelete = True

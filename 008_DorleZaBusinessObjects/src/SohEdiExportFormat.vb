@@ -644,6 +644,7 @@ Public Class SohEdiExportFormat
                     For lp As Integer = 0 To unCheckedValues.Length - 1
                         Dim notCheckedNetworkId As Integer = CInt(unCheckedValues(lp))
                         .ClearFilterParameters()
+                        .Id = notCheckedNetworkId
                         If Me.RecordExists(filterArguments) Then
                             EnforceDelete = True
                             'Bulk save

@@ -1087,6 +1087,7 @@ Public Class StockTakeGroup
                     For row As Integer = 0 To unCheckedValues.Length - 1
                         val = CInt(unCheckedValues(row))
                         .ClearFilterParameters()
+                        .Id("=") = val
                         'check whether the entity exists
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True  'removes all records

@@ -626,6 +626,7 @@ Public Class SubVariety
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         value = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = value
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays set on this instance after the loop.
                             EnforceDelete = True

@@ -494,6 +494,7 @@ Public Class SubVarietyGroup
             For iIdx = 0 To unCheckedValues.Length - 1
                 Dim iId As Integer = CInt(unCheckedValues(iIdx))
                 .ClearFilterParameters()
+                .Id("=") = iId
                 'Find it in the checked collection
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True

@@ -875,6 +875,7 @@ Imports Torvovia.Interfaces
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = unCheckedId
 
                         'If the record exists then delete it
                         If RecordExists(filterArgs) Then

@@ -486,6 +486,7 @@ Public Class SubsidyType
       For i As Integer = 0 To unCheckedValues.Length - 1
         Dim manyId As Integer = CInt(unCheckedValues(i))
         .ClearFilterParameters()
+        .Id("=") = manyId
         If RecordExists(args) Then
           EnforceDelete = True
           Dim result1 As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)

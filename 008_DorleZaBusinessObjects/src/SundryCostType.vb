@@ -964,6 +964,7 @@ Public Class SundryCostType
                 Dim value As Integer = CInt(unCheckedValues(unCheckedCounter))
                 'Check delete
                 .ClearFilterParameters()
+                .Id = value
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -582,6 +582,7 @@ Public Class SundryCostTypeGrade
         'Note set UnMark all leaves these records are to be deleted 
         Dim child_id As Integer = CInt(unCheckedValues(I))
         .ClearFilterParameters()
+        .Id = child_id
 
 				If RecordExists(filterArgs) Then
           Me.EnforceDelete = True

@@ -620,6 +620,7 @@ Public Class SundryCostTypeHandlingUnit
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim value As Integer = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id("=") = value
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim methodResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

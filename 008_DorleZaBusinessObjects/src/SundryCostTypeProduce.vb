@@ -532,6 +532,7 @@ Public Class SundryCostTypeProduce
                     For unChecked = 0 To unCheckedValues.Length - 1
                         checked = CInt(unCheckedValues(unChecked))
                         .ClearFilterParameters()
+                        .Id("=") = checked
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim res As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

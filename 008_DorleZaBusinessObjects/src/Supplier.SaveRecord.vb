@@ -155,6 +155,7 @@ Partial Public Class Supplier
                     For liLoop = 0 To unCheckedValues.Length - 1
                         Dim mi_ChildId = CInt(unCheckedValues(liLoop))
                         .ClearFilterParameters()
+                        .Id("=") = mi_ChildId
                         If RecordExists(lo_fa) Then
                             ' EnforceDelete is set before deleting. In DeleteRecord it makes rows
                             ' already past their DeletedDate be removed rather than skipped.

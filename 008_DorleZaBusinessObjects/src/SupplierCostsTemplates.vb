@@ -610,6 +610,7 @@ Public Class SupplierCostsTemplates : Inherits BaseBusinessClass
                     For n As Integer = 0 To unCheckedValues.Length - 1
                         Dim value As Integer = CInt(unCheckedValues(n))
                         .ClearFilterParameters()
+                        .Id = value
 
 
                         If RecordExists(filterArgs) Then

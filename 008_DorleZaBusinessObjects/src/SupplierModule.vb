@@ -1102,6 +1102,7 @@ Public Class SupplierModule
 			' Check for Records against this parent object
 			' See if a Child Object Record Already Exists
 			myFA.ClearFilterParameters()
+			myFA.Id = unCheckedValue
 
 			If RecordExists(myFilterArguments) Then
 				' A Record Exists For This Combination, So Delete It 

@@ -579,6 +579,7 @@ Public Class SupplierModulePickerGroup
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = unCheckedId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays True on this instance afterwards, so it also
                             ' affects later DeleteRecord and DeleteRecordsBy calls made through

@@ -535,6 +535,7 @@ Public Class SupplierProductDeductionDefault
 					For i = 0 To unCheckedValues.Length - 1
 						nCheckedId = unCheckedValues(i)
 						.ClearFilterParameters()
+						.Id = nCheckedId
 						If Me.RecordExists(filterArgs) Then
 							EnforceDelete = True
 							Dim deleteMethod As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs,

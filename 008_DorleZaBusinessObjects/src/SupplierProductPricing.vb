@@ -753,6 +753,7 @@ Public Class SupplierProductPricing : Inherits BaseBusinessClass
                     For count = 0 To unCheckedValues.Length - 1
                         Dim checkedValue As Integer = unCheckedValues(count)
                         .ClearFilterParameters()
+                        .Id = checkedValue
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim result = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -607,6 +607,7 @@ Public Class SupplierSpecificVariety
                     For i = 0 To unCheckedValues.Length - 1
                         Dim unCheckedValue As Integer = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id = unCheckedValue
                         If Me.RecordExists(filterArgs) Then
                             ' EnforceDelete stays set on this instance after the loop.
                             Me.EnforceDelete = True

@@ -512,6 +512,7 @@ Public ReadOnly Property CreatedDateTime() As DateTime
                     For i = 0 To unCheckedValues.Length - 1
                         intCheckedValue = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = intCheckedValue
                         If Me.RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             myResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

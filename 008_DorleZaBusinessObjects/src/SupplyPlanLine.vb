@@ -1294,6 +1294,7 @@ Public Class SupplyPlanLine
       For iCnt As Int32 = 0 To (unCheckedValues.Length - 1)
         Dim iValue As Int32 = unCheckedValues(iCnt)
         .ClearFilterParameters()
+        .Id = iValue
 
         If RecordExists(args) Then
           EnforceDelete = True

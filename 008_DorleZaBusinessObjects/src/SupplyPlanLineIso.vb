@@ -496,6 +496,7 @@ Imports Torvovia.Interfaces
                         Dim iChildId As Integer = CInt(unCheckedValues(i))
 
                         .ClearFilterParameters()
+                        .Id("=") = iChildId
 
                         If RecordExists(filterClearedArgs) Then
 

@@ -699,6 +699,7 @@ Public Class TagType
 
                         Dim currentWeighmentId = CInt(unCheckedValues(counter))
                         .ClearFilterParameters()
+                        .Id = currentWeighmentId
 
                         If RecordExists(filterArgs) Then
 

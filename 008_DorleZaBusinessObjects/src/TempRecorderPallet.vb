@@ -521,6 +521,7 @@ Public Class TempRecorderPallet
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim intId As Integer = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id = intId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete is left True on this instance after the loop, which
                             ' changes later DeleteRecord and GetDeleteFilterArguments behaviour.

@@ -551,6 +551,7 @@ Partial Public Class TemperatureSet
             relatedKey = CType(unCheckedValues(i), Integer)
 
             .ClearFilterParameters()
+            .Id = relatedKey
 
             If RecordExists(filterArgs) Then
 

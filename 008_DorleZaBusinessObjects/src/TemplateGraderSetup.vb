@@ -712,6 +712,7 @@ Public Class TemplateGraderSetup
                     For i = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Int32 = CType(unCheckedValues(i), Int32)
                         .ClearFilterParameters()
+                        .Id = unCheckedId
                         If RecordExists(x) Then
                             Me.EnforceDelete = True
                             Dim deleteResult As IMethodResult = Me.DeleteRecordsByFilterArguments(x, False, True)

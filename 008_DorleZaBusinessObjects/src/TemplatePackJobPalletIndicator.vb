@@ -471,6 +471,7 @@ Public Class TemplatePackJobPalletIndicator
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim iCheckedId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = iCheckedId
 
                         If RecordExists(FilterArgs) Then
                             'the record is being unchecked so delete it 

@@ -596,6 +596,7 @@ Public Class ThroughputChargeRate
             For i = 0 To unCheckedValues.Length - 1
                 Dim uncheckedValue As Integer = unCheckedValues(i)
                 .ClearFilterParameters()
+                .Id = uncheckedValue
                 If RecordExists(defaultFilters) Then
                     ' delete the record ! 
 

@@ -546,6 +546,7 @@ Public Class ThroughputComponent
       For i = 0 To unCheckedValues.Length - 1
         itemId = CType(unCheckedValues(i), Integer)
         .ClearFilterParameters()
+        .Id = itemId
         If RecordExists(filtArgs) Then
           EnforceDelete = True
           Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(filtArgs, False, True)

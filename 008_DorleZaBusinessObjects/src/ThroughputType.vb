@@ -486,6 +486,7 @@ Public Class ThroughputType
                     For count = 0 To unCheckedValues.Length - 1
                         secondId = CType(unCheckedValues(count), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = secondId
                         If RecordExists(existingArgs) Then
                             'remove
                             EnforceDelete = True

@@ -816,6 +816,7 @@ Partial Public Class ThroughputTypeComponentRate
                         'Delete the record if it exists
                         Dim value As Integer = CInt(unCheckedValues(n))
                         .ClearFilterParameters()
+                        .Id("=") = value
 
                         If Me.RecordExists(filterArguments) Then
                             ' EnforceDelete stays set on this object after the call, so it also

@@ -727,6 +727,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             For currentIndex As Integer = 0 To unCheckedValues.Length - 1
                 obj1Id = unCheckedValues(currentIndex)
                 .ClearFilterParameters()
+                .Id = obj1Id
 
                 If RecordExists(FilterArgs) Then
                     ' EnforceDelete is set on this object before the delete and is not reset

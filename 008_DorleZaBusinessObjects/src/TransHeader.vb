@@ -640,6 +640,7 @@ Public Class TransHeader
             For i = 0 To unCheckedValues.Length - 1
                 value = CType(unCheckedValues(i), Integer)
                 .ClearFilterParameters()
+                .Id = value
 
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True

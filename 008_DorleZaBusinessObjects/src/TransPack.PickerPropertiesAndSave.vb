@@ -425,6 +425,7 @@ Partial Public Class TransPack
             For count As Integer = 0 To unCheckedValues.Length - 1
                 iUncheckedId = CInt(unCheckedValues(count))
                 .ClearFilterParameters()
+                .Id("=") = iUncheckedId
                 If RecordExists(args) Then
                     'EnforceDelete = True is used here to ensure that the record is dleeted rather than just set 'inactive'
                     EnforceDelete = True

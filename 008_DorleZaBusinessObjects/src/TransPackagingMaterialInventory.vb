@@ -1053,6 +1053,7 @@ Public Class TransPackagingMaterialInventory
                     For n As Integer = 0 To unCheckedValues.Length - 1
                         Dim refId As Integer = CInt(unCheckedValues(n))
                         .ClearFilterParameters()
+                        .Id("=") = refId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete is set on this object and stays set after the method
                             ' returns, so later deletes through this instance are enforced too.

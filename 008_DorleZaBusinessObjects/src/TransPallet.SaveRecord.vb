@@ -421,6 +421,7 @@ Partial Public Class TransPallet
                     For index As Integer = 0 To unCheckedValues.Length - 1
                         Dim childId As Integer = CType(unCheckedValues(index), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = childId
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             ' As with the save loop, the first failed delete returns

@@ -674,6 +674,7 @@ Public Class TransPalletPrintJob
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim id2 As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id = id2
                 If Me.RecordExists(filterArgs) Then
                     Me.EnforceDelete = True
                     Dim retStatus As Torvovia.Interfaces.IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

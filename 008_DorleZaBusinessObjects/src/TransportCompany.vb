@@ -1079,6 +1079,7 @@ Public Class TransportCompany
                     For unCheckedIndex As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CInt(unCheckedValues(unCheckedIndex))
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays set on this instance after the loop, so later
                             ' deletes through the same object are forced as well.

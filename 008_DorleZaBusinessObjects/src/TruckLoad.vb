@@ -880,6 +880,7 @@ Public Class TruckLoad
 
                         'Setup the filter arguments and determine whether the item is currently checked
                         .ClearFilterParameters()
+                        .Id("=") = itemId
 
                         If Me.RecordExists(checkFilterArgs) Then
                             'Code to delete item

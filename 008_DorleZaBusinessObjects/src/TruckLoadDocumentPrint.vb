@@ -636,6 +636,7 @@ Public Class TruckLoadDocumentPrint
                         Dim iId As Integer = CInt(unCheckedValues(i))
 
                         .ClearFilterParameters()
+                        .Id("=") = iId
 
                         If Me.RecordExists(fa) Then
 

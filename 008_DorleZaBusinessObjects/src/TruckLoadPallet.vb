@@ -896,6 +896,7 @@ Public Class TruckLoadPallet
                     For index = 0 To unCheckedValues.Length - 1
                         Dim replyID As Integer = CType(unCheckedValues(index), Integer)
                         .ClearFilterParameters()
+                        .Id = replyID
                         ' Remove check box untick record (only if it currently exists)
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True

@@ -575,6 +575,7 @@ Public Class TruckLoadReportFormat
             For i As Integer = 0 To unCheckedValues.Length - 1
                 checkedItemId = unCheckedValues(i)
                 .ClearFilterParameters()
+                .Id = checkedItemId
 
                 If RecordExists(filterArguments) Then
                     EnforceDelete = True

@@ -486,6 +486,7 @@ Public Class UnitOfMeasure
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim label As Integer = CType(unCheckedValues(i), Integer)
                 .ClearFilterParameters()
+                .Id("=") = label
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -687,6 +687,7 @@ Public Class UserPalletCardPrinter
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedValue As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = unCheckedValue
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -710,6 +710,7 @@ Public Class Variety
             For iRecIndex = 0 To unCheckedValues.Length - 1
                 currentUnCheckedValue = CType(unCheckedValues(iRecIndex), Integer)
                 .ClearFilterParameters()
+                .Id = currentUnCheckedValue
                 If RecordExists(FilterArgs) Then
                     EnforceDelete = True
                     Result = DeleteRecordsByFilterArguments(FilterArgs, False, True)

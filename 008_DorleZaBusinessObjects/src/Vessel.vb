@@ -430,6 +430,7 @@ Public Class Vessel
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim currentVesselId As Integer = unCheckedValues(i)
                 .ClearFilterParameters()
+                .Id = currentVesselId
                 If RecordExists(args) Then
                     'Delete
                     EnforceDelete = True

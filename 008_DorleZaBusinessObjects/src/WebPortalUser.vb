@@ -563,6 +563,7 @@ Imports Torvovia.Interfaces
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id = unCheckedId
                         If Me.RecordExists(fltArgs) Then
                             'Record exists, so delete it
                             Me.EnforceDelete = True

@@ -634,6 +634,7 @@ Public Class WriteOffPack
           For L = 0 To unCheckedValues.Length - 1
             intId = CInt(unCheckedValues(L))
             .ClearFilterParameters()
+            .Id = intId
 
             If Me.RecordExists(parms) Then
               Me.EnforceDelete = True

@@ -668,6 +668,7 @@ Public Class PaymentPoolVariety
                     For i As Integer = 0 To (unCheckedValues.Length - 1)
                         lngItemKey = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id("=") = lngItemKey
                         If RecordExists(filter) Then
                             ' Enforce the delete to bypass any built in deleting rules
                             EnforceDelete = True

@@ -695,6 +695,7 @@ Public Class PackrunProcessingType : Inherits BaseBusinessClass
             For n = 0 To unCheckedValues.Length - 1
                 value2 = unCheckedValues(n)
                 .ClearFilterParameters()
+                .Id = value2
 
                 If Not RecordExists(filterArgs) Then Continue For
                 Me.EnforceDelete = True

@@ -688,11 +688,11 @@ Imports System.ComponentModel.DataAnnotations
             ' The stored DeletedDate is compared with the server's date, so the outcome does
             ' not depend on the client clock. Both sides of the And are evaluated, so the
             ' server date is always fetched. This test runs before the open result is checked.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If deleteResult.Result <> IMethodResult.MethodResultStatus.Complete Then
+                Return deleteResult
+            ElseIf DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 'The Record is already deleted and delete is not enforced
                 Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
-            ElseIf deleteResult.Result <> IMethodResult.MethodResultStatus.Complete Then
-                Return deleteResult
             End If
 
             '2. Check DeleteOK

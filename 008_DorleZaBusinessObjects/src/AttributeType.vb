@@ -760,10 +760,10 @@ Public Class AttributeType : Inherits Torvovia.Core.BaseBusinessClass
                     ' This check uses the DeletedDate of the record just opened. When it is
                     ' earlier than the server date and EnforceDelete is off, the call returns
                     ' Success without running the delete, audit or broadcast.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
-                        Return New MethodResult(IMethodResult.MethodResultStatus.Success)
-                    ElseIf myResult.Result <> IMethodResult.MethodResultStatus.Success Then
+                    If myResult.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return myResult
+                    ElseIf Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                        Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 
 

@@ -730,12 +730,12 @@ Public Class CommsMethod
 
           ' A DeletedDate earlier than the server date counts as already deleted, so repeating a
           ' delete returns success without touching the row unless EnforceDelete is set.
-          If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
-            'record has already been deleted.
-            Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
-          ElseIf result.Result <> IMethodResult.MethodResultStatus.Successful Then
+          If result.Result <> IMethodResult.MethodResultStatus.Successful Then
             'record not found in the database.
             Return result
+          ElseIf Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            'record has already been deleted.
+            Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
           End If
 
           ' True is passed as ignoreWarnings whatever the caller asked for, so warnings never

@@ -718,10 +718,10 @@ Public Class CustomerMobileProduct
                     ' A record whose DeletedDate is already before the server date counts as
                     ' deleted, so Success is returned without deleting again unless EnforceDelete
                     ' is set. And evaluates both sides, so the server date is always fetched.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
-                        Return New MethodResult(MethodResultStatus.Success)
-                    ElseIf (result.Result <> MethodResultStatus.Success) Then
+                    If (result.Result <> MethodResultStatus.Success) Then
                         Return result
+                    ElseIf DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                        Return New MethodResult(MethodResultStatus.Success)
                     End If
 
 

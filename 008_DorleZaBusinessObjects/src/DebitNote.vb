@@ -1005,10 +1005,10 @@ Partial Public Class DebitNote
                     ' A record whose DeletedDate is already before the server date is treated
                     ' as deleted and reported as a success without touching children, unless
                     ' EnforceDelete is set.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
-                        Return New MethodResult(IMethodResult.MethodResultStatus.Success)
-                    ElseIf methodResult.Result <> IMethodResult.MethodResultStatus.Success Then
+                    If methodResult.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return methodResult
+                    ElseIf DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                        Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 
                     ' ignoreWarnings is forced to True here, so child lines and operational

@@ -43,13 +43,13 @@ Partial Public Class Despatch
                 result = Me.OpenRecord(value)
 
                 ' Check deleted date
-                If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                If result.Result <> IMethodResult.MethodResultStatus.Successful Then
+                    Return result
+                ElseIf Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                     ' A deleted date already earlier than the server date means the record
                     ' counts as deleted, so success is reported and nothing is touched.
                     ' EnforceDelete skips this shortcut and carries on with the delete.
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
-                ElseIf result.Result <> IMethodResult.MethodResultStatus.Successful Then
-                    Return result
                 End If
 
                 ' Check that the record can be deleted

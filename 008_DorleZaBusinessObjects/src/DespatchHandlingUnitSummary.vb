@@ -1084,10 +1084,10 @@ Public Class DespatchHandlingUnitSummary
             ' The server's clock is used, not the client's. A line whose DeletedDate is already
             ' past counts as deleted and reports success without further work, unless
             ' EnforceDelete is set.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
-                Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
-            ElseIf mRes.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then
+            If mRes.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then
                 Return mRes
+            ElseIf Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If
 
             ' The steps run in order: delete checks, child deletes, then the row itself. The first

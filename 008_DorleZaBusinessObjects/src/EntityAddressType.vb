@@ -651,10 +651,10 @@ Public Class EntityAddressType : Inherits BaseBusinessClass : Implements IFileIm
 
             ' A record whose DeletedDate is earlier than the server date returns Success here
             ' without touching the database, unless EnforceDelete is set.
-            If DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
-                Return New MethodResult(MethodResultStatus.Success)
-            ElseIf deleteResult.Result <> MethodResultStatus.Success Then
+            If deleteResult.Result <> MethodResultStatus.Success Then
                 Return deleteResult
+            ElseIf DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                Return New MethodResult(MethodResultStatus.Success)
             End If
 
             ' ignoreWarnings is forced to True here, whatever the caller passed.

@@ -971,11 +971,11 @@ Public Class EntityDocumentEmailAddress : Inherits Torvovia.Core.BaseBusinessCla
                    Dim filterArgs As EntityDocumentEmailAddress.FilterArguments
                    Try
                        result = OpenRecord(value)
-                       If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (EnforceDelete = False) Then
+                       If (result.Result <> IMethodResult.MethodResultStatus.Successful) Then
+                           Return result
+                       ElseIf DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (EnforceDelete = False) Then
                            'it was already soft deleted
                            Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
-                       ElseIf (result.Result <> IMethodResult.MethodResultStatus.Successful) Then
-                           Return result
                        End If
 
                        ' DeleteRecordOK sets EnforceDelete to True on this object, and it stays

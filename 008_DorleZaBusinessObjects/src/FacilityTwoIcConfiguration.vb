@@ -859,10 +859,10 @@ Public Class FacilityTwoIcConfiguration
                     Dim mr As IMethodResult = OpenRecord(value)
 
                     'Check current record hasn't already been deleted
-                    If Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
-                        Return New MethodResult(IMethodResult.MethodResultStatus.Success)
-                    ElseIf mr.Result <> IMethodResult.MethodResultStatus.Success Then
+                    If mr.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return mr
+                    ElseIf Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+                        Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 
                     'Check constraints using OK functionality

@@ -677,11 +677,11 @@ Public Class FreshInsightsDataConfigurationType
             ' A DeletedDate earlier than the server's current date counts as already deleted, and
             ' the call succeeds without running anything. EnforceDelete forces the delete to go
             ' ahead anyway.
-            If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
+            If result.Result <> IMethodResult.MethodResultStatus.Successful Then
+                Return result
+            ElseIf (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
                 'already deleted
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
-            ElseIf result.Result <> IMethodResult.MethodResultStatus.Successful Then
-                Return result
             End If
 
             ' Steps run in order: permission check, then children, then this row. If any step is

@@ -1055,10 +1055,10 @@ Public Class FreshPlatformReportFilter
                     Dim r As IMethodResult = OpenRecord(value)
                     ' When the opened DeletedDate is earlier than the server date and
                     ' EnforceDelete is off, the call returns OK and nothing is deleted.
-                    If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
-                        Return New MethodResult(MethodResultStatus.Ok)
-                    ElseIf r.Result <> MethodResultStatus.Ok Then
+                    If r.Result <> MethodResultStatus.Ok Then
                         Return r
+                    ElseIf (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
+                        Return New MethodResult(MethodResultStatus.Ok)
                     End If
 
                     ' DeleteRecordOK is always called with True here, so warnings never stop

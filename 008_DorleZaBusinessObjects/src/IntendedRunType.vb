@@ -603,12 +603,12 @@ Public Class IntendedRunType
                     ' A DeletedDate earlier than the server's current date is treated as already
                     ' deleted and returns Successful without deleting again. EnforceDelete skips
                     ' this shortcut.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
-                        'record has already been deleted
-                        Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful)
-                    ElseIf methodResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then
+                    If methodResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then
                         'open record failed
                         Return methodResult
+                    ElseIf DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                        'record has already been deleted
+                        Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful)
                     End If
                     'ensures DeleteRecordOK permits deletion 
                     methodResult = DeleteRecordOK(value, True)

@@ -704,10 +704,10 @@ Public Class InwardsReceiptStatus
           ' A record whose DeletedDate is before the server date counts as already deleted. It
           ' returns Success without touching the database unless EnforceDelete is set.
           methodResult = OpenRecord(value)
-          If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
-            Return New MethodResult(IMethodResult.MethodResultStatus.Success)
-          ElseIf methodResult.Result <> IMethodResult.MethodResultStatus.Success Then
+          If methodResult.Result <> IMethodResult.MethodResultStatus.Success Then
             Return methodResult
+          ElseIf Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+            Return New MethodResult(IMethodResult.MethodResultStatus.Success)
           End If
 
           ' ignoreWarnings is passed as True here, so warnings never stop this delete. Only an

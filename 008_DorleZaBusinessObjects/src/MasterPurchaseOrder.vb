@@ -2027,10 +2027,10 @@ Public Class MasterPurchaseOrder
 
                     ' 2* If record has been prevously marked as deleted then return OK as it has already
                     ' 	 been deleted.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
-                        Return New MethodResult(IMethodResult.MethodResultStatus.zalbeRexOK)
-                    ElseIf methResult.Result <> IMethodResult.MethodResultStatus.zalbeRexOK Then
+                    If methResult.Result <> IMethodResult.MethodResultStatus.zalbeRexOK Then
                         Return methResult
+                    ElseIf Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                        Return New MethodResult(IMethodResult.MethodResultStatus.zalbeRexOK)
                     End If
 
                     'DO NOT PERFORM ASSOCIATED DELETIONS HERE.  THIS IS TO BE DONE AS A POST TASK

@@ -829,12 +829,12 @@ Public Class MasterPurchaseOrderOperationalCost : Inherits BaseBusinessClass
                     ' A record whose DeletedDate is already before the server date is reported as
                     ' Success without being touched, unless EnforceDelete is set. This comparison
                     ' happens before the OpenRecord result is examined.
-                    If DeletedDate < MyBase.mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If iResult.Result <> IMethodResult.MethodResultStatus.Success Then
+                        Return iResult
+
+                    ElseIf DeletedDate < MyBase.mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         'can't delete this record (it could be enforced deleted if not for this line).
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
-
-                    ElseIf iResult.Result <> IMethodResult.MethodResultStatus.Success Then
-                        Return iResult
 
                     End If
 

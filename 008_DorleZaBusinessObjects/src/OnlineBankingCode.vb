@@ -1368,10 +1368,10 @@ Public Class OnlineBankingCode
                 ' The open result is examined only after the already-deleted test.
                 methResult = OpenRecord(value)
                 'Record is already deleted physically or logically.  Neither is required
-                If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
-                    Return New MethodResult(MethodResultStatus.Success)
-                ElseIf methResult.Result <> IMethodResult.MethodResultStatus.Success Then
+                If methResult.Result <> IMethodResult.MethodResultStatus.Success Then
                     Return methResult
+                ElseIf (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
+                    Return New MethodResult(MethodResultStatus.Success)
                 End If
 
                 'Check if the record can be deleted

@@ -829,10 +829,10 @@ Inherits BaseBusinessClass
                ' Success without deleting anything. This test runs before the result of OpenRecord
                ' is checked.
                oResult = OpenRecord(value)
-               If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
-                  Return New MethodResult(Success)
-               ElseIf oResult.Result <> Success Then
+               If oResult.Result <> Success Then
                   Return oResult
+               ElseIf DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                  Return New MethodResult(Success)
                End If
 
                ' The lock check always runs with warnings ignored here, whatever ignoreWarnings

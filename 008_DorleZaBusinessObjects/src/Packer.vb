@@ -852,10 +852,10 @@ Public Class Packer
                     Dim mr As IMethodResult = OpenRecord(value)
 
                     'Special case for a record that is already deleted
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
-                        Return New MethodResult(IMethodResult.MethodResultStatus.ResultOk)
-                    ElseIf mr.Result <> IMethodResult.MethodResultStatus.ResultOk Then
+                    If mr.Result <> IMethodResult.MethodResultStatus.ResultOk Then
                         Return mr
+                    ElseIf Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+                        Return New MethodResult(IMethodResult.MethodResultStatus.ResultOk)
                     End If
 
                     ' Warnings are ignored at this point, so only errors such as current

@@ -1005,11 +1005,11 @@ Imports DorleZa.Models
                     ' A DeletedDate earlier than the server's current date counts as already
                     ' deleted. Unless EnforceDelete is set, that returns Successful with no
                     ' further work, which makes repeat deletes harmless.
-                    If Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Me.EnforceDelete = False Then
+                    If result.Result <> IMethodResult.MethodResultStatus.Successful Then
+                        Return result
+                    ElseIf Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Me.EnforceDelete = False Then
                         'only return result success if already deleted and delete not being enforced
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
-                    ElseIf result.Result <> IMethodResult.MethodResultStatus.Successful Then
-                        Return result
                     End If
 
                     'Is this delete OK?'

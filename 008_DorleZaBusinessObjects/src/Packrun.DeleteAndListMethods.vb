@@ -52,10 +52,10 @@ Partial Public Class Packrun
                     ' the database, unless EnforceDelete asks for the row to be removed
                     ' anyway. The date comes from the server through mDbTransaction, not from
                     ' the local clock.
-                    If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (Not EnforceDelete) Then
-                        Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
-                    ElseIf returnValue.Result <> IMethodResult.MethodResultStatus.Successful Then
+                    If returnValue.Result <> IMethodResult.MethodResultStatus.Successful Then
                         Return returnValue
+                    ElseIf (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (Not EnforceDelete) Then
+                        Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
 
                     ' DeleteRecordOK must pass before any child is removed, so a refused

@@ -617,10 +617,10 @@ Imports DorleZa.DapperObjects
                         ' This test runs before the OpenRecord result is checked. If the stored
                         ' DeletedDate is earlier than the server's current date and EnforceDelete
                         ' is off, success is returned without running the delete command.
-                        If Me.DeletedDate < CType(mSysArgs, ISystemArguments).GetServerDate(mDbTransaction) And Not EnforceDelete Then
-                            Return New MethodResult(MethodResultStatus.Successful)
-                        ElseIf myResult.Result <> MethodResultStatus.Successful Then
+                        If myResult.Result <> MethodResultStatus.Successful Then
                             Return myResult
+                        ElseIf Me.DeletedDate < CType(mSysArgs, ISystemArguments).GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                            Return New MethodResult(MethodResultStatus.Successful)
                         End If
 
                         ' Called with ignoreWarnings True, so only an error message stops the

@@ -637,12 +637,12 @@ Public Class PackrunCreationFrequency
                     ' A record whose DeletedDate is earlier than server time counts as already
                     ' soft deleted. It returns success with no SQL, unless EnforceDelete is set.
                     ' This test comes before the OpenRecord result is examined.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not MyBase.EnforceDelete Then
-                        ' Already Soft Deleted - Neither OK nor Warning
-                        Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
-                    ElseIf result.Result <> IMethodResult.MethodResultStatus.Successful Then
+                    If result.Result <> IMethodResult.MethodResultStatus.Successful Then
                         ' deal with NOT Successful
                         Return result
+                    ElseIf Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not MyBase.EnforceDelete Then
+                        ' Already Soft Deleted - Neither OK nor Warning
+                        Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
 
                     ' no records or soft-deletion or "OK Delete Warning" encountered, 

@@ -929,13 +929,13 @@ Partial Public Class PaymentAccount
             methodResult = OpenRecord(value)
 
             'Check to see that the Deleted Date needs to be removed first (this means that an ENFORCED delete has been run previously). 
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (Not EnforceDelete) Then
-
-                Return (New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success))
-
-            ElseIf methodResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
+            If methodResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
 
                 Return (methodResult)
+
+            ElseIf DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (Not EnforceDelete) Then
+
+                Return (New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success))
 
             End If
 

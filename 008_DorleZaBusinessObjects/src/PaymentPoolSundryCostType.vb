@@ -902,10 +902,10 @@ Partial Public Class PaymentPoolSundryCostType
                     ' A record whose DeletedDate is already before the server date counts as
                     ' deleted, and the method returns success without running the delete
                     ' command. Only EnforceDelete forces the delete to go ahead.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
-                        Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
-                    ElseIf objResult.Result <> IMethodResult.MethodResultStatus.Successful Then
+                    If objResult.Result <> IMethodResult.MethodResultStatus.Successful Then
                         Return (objResult)
+                    ElseIf DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                        Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
                     ' True is always passed here, so on the local path warnings never stop a
                     ' delete started by DeleteRecord, whatever ignoreWarnings the caller gave.

@@ -799,10 +799,10 @@ Imports System.Runtime.Serialization
           ' A record whose DeletedDate is before the server date counts as already deleted. In
           ' that case Pass is returned and nothing is removed, unless EnforceDelete is set. This
           ' test runs before the OpenRecord result is checked.
-          If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
-            Return New MethodResult(MethodResult.MethodResultStatus.Pass)
-          ElseIf methodResult.Result <> MethodResult.MethodResultStatus.Pass Then
+          If methodResult.Result <> MethodResult.MethodResultStatus.Pass Then
             Return methodResult
+          ElseIf DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            Return New MethodResult(MethodResult.MethodResultStatus.Pass)
           End If
 
           ' Check Delete Processing (Transactions and Warnings)

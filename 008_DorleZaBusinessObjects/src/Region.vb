@@ -806,10 +806,10 @@ Public Class Region
 						result = Me.OpenRecord(value)
 
 						' Test if record can be deleted and if so delete it.  Return status if failed or not found
-						If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
-							Return New MethodResult(IMethodResult.MethodResultStatus.Success)
-						ElseIf result.Result <> IMethodResult.MethodResultStatus.Success Then
+						If result.Result <> IMethodResult.MethodResultStatus.Success Then
 							Return result
+						ElseIf Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+							Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 						End If
 
 						' Warnings are ignored here regardless of the caller's ignoreWarnings

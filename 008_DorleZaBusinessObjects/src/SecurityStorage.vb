@@ -790,10 +790,10 @@ Partial Public Class SecurityStorage
                     ' A DeletedDate already before the server date means the record is deleted.
                     ' Unless EnforceDelete is set, deleting it again returns Success and changes
                     ' nothing.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
-                        Return New MethodResult(IMethodResult.MethodResultStatus.Success)
-                    ElseIf result.Result <> IMethodResult.MethodResultStatus.Success Then
+                    If result.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return result
+                    ElseIf DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+                        Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 
                     ' Warnings are always ignored here. Only an error from DeleteRecordOK stops

@@ -910,10 +910,10 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                 currentResult = OpenRecord(value)
                 ' A DeletedDate before the server date counts as already deleted, and success is
                 ' returned without touching the row. EnforceDelete bypasses this step.
-                If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
-                    Return New MethodResult(IMethodResult.MethodResultStatus.Succeeded)
-                ElseIf currentResult.Result <> IMethodResult.MethodResultStatus.Succeeded Then
+                If currentResult.Result <> IMethodResult.MethodResultStatus.Succeeded Then
                     Return currentResult
+                ElseIf (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
+                    Return New MethodResult(IMethodResult.MethodResultStatus.Succeeded)
                 End If
 
                 ' ignoreWarnings is always passed as True here, so warnings from DeleteRecordOK

@@ -607,11 +607,11 @@ Imports System.ComponentModel.DataAnnotations
 					_methodResult = Me.OpenRecord(value)
 					' A record whose deleted date is already before the server date is reported as
 					' deleted without changes, unless EnforceDelete is set.
-					If Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Me.EnforceDelete = False Then
+					If _methodResult.Result <> IMethodResult.MethodResultStatus.Valid Then
+						Return _methodResult
+					ElseIf Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Me.EnforceDelete = False Then
 						' Cannot delete a deleted record
 						Return New MethodResult(IMethodResult.MethodResultStatus.Valid)
-					ElseIf _methodResult.Result <> IMethodResult.MethodResultStatus.Valid Then
-						Return _methodResult
 					End If
 
 

@@ -687,10 +687,10 @@ Partial Public Class DeliveryMethod
 				Try
 
 					rp = OpenRecord(value)
-					If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
-						Return New MethodResult(MethodResultStatus.MethodResult_Success)
-					ElseIf rp.Result <> MethodResultStatus.MethodResult_Success Then
+					If rp.Result <> MethodResultStatus.MethodResult_Success Then
 						Return rp
+					ElseIf DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+						Return New MethodResult(MethodResultStatus.MethodResult_Success)
 					End If
 
 					' ignoreWarnings is passed as True whatever the caller asked for, so only

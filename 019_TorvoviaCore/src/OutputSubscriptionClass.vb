@@ -976,10 +976,10 @@ Partial Public Class OutputSubscription
 				Try
 					result = OpenRecord(value)
 
-					If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
-						Return New MethodResult(IMethodResult.MethodResultStatus.Success)
-					ElseIf result.Result <> IMethodResult.MethodResultStatus.Success Then
+					If result.Result <> IMethodResult.MethodResultStatus.Success Then
 						Return result
+					ElseIf DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+						Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 					End If
 
 					result = DeleteRecordOK(value, True)

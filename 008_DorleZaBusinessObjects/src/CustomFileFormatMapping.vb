@@ -1186,6 +1186,8 @@ Public Class [CustomFileFormatMapping]
 			For index As Integer = 0 To unCheckedValues.Length - 1
 				Dim unCheckedId As Integer = CInt(unCheckedValues(index))
 				.ClearFilterParameters()
+				.CustomFileFormatId = parentIdValue
+				.CustomFileFormatMappingExportFieldId = unCheckedId
 				If RecordExists(filterArguments) Then
 					EnforceDelete = True
 					Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArguments, False, True)

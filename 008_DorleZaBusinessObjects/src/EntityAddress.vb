@@ -1217,6 +1217,7 @@ Public Class EntityAddress
             For i As Integer = 0 To unCheckedValues.Length - 1
                 With CInt(unCheckedValues(i))
                     filterArgs.ClearFilterParameters()
+                    filterArgs.Id("=") = CInt(unCheckedValues(i))
                     If RecordExists(filterArgs:=filterArgs) Then
                         EnforceDelete = True
                         Dim MethodResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -455,6 +455,8 @@ End Function
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         iIn = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .FacilityId("=") = iOut
+                        .AppUserId("=") = iIn
                         If Me.RecordExists(filter) Then
                             EnforceDelete = True
                             Dim delResult As IMethodResult = DeleteRecordsByFilterArguments(filter, False, True)

@@ -556,6 +556,7 @@ Public Class ImportProductMapping
                         Dim ImportProductMappingId As Integer = CInt(unCheckedValues(i))
                         'If the record exists then delete it.
                         .ClearFilterParameters()
+                        .Id() = ImportProductMappingId
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

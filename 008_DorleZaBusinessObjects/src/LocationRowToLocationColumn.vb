@@ -599,6 +599,8 @@ Public Class LocationRowToLocationColumn
                     For LocationRowToLocationColumnId = 0 To unCheckedValues.Length - 1
                         Dim childId As Integer = CInt(unCheckedValues(LocationRowToLocationColumnId))
                         .ClearFilterParameters()
+                        .LocationRowId("=") = myParentId
+                        .LocationColumnId("=") = childId
                         If Me.RecordExists(myDbFilter) Then
                             Me.EnforceDelete = True
                             Dim deleteRes As IMethodResult = Me.DeleteRecordsByFilterArguments(myDbFilter, False, True)

@@ -443,6 +443,8 @@ Imports Torvovia.Interfaces
                     For checkValuesIndex = 0 To unCheckedValues.Length - 1
                         chkId = unCheckedValues(checkValuesIndex)
                         .ClearFilterParameters()
+                        .LocationRowId = mainId
+                        .LocationHeightRackingId = chkId
                         If Not RecordExists(filter) Then
                             '
                             ' Record not already marked as deleted

@@ -612,6 +612,8 @@ Inherits BaseBusinessClass
 
                   iValue = CType(unCheckedValues(i), Integer)
                   .ClearFilterParameters()
+                  .PackJobId("=") = iParentId
+                  .GraderDropId("=") = iValue
 
                   If RecordExists(filter) Then
                      EnforceDelete = True

@@ -572,6 +572,8 @@ Public Class PackJobToPrintingStationArea
                     Dim removeId = CInt(unCheckedValues(counter))
                     With fa
                         .ClearFilterParameters()
+                        .PackJobId() = parentKeyId
+                        .PrintingStationAreaId() = removeId
 
                         If RecordExists(fa) Then
                             'do remove

@@ -603,6 +603,8 @@ Public Class PackagingMaterialToPackagingTag
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim recId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .PackagingMaterialId("=") = parentKeyId
+                        .IdentifyingTagId("=") = recId
                         If RecordExists(childArgs) Then
                             ' EnforceDelete is left True on this instance after the loop, so later
                             ' DeleteRecord and GetDeleteFilterArguments calls on it behave as

@@ -835,6 +835,8 @@ Public Class PackrunLabourUnit
                     For I = 0 To unCheckedValues.Length - 1
                         intUnSelectedLabourRoleId = CType(unCheckedValues.GetValue(I), Integer)
                         .ClearFilterParameters()
+                        .PackrunId("=") = intPackrunId
+                        .LabourRoleId("=") = intUnSelectedLabourRoleId
                         If RecordExists(args) Then
                             EnforceDelete = True
                             Dim methodResult As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)

@@ -585,6 +585,11 @@ Public Class PackrunToGrader
             For i = 0 To unCheckedValues.Length - 1
                 Dim childValue As Integer = unCheckedValues(i)
                 .ClearFilterParameters()
+                If parentObjectTypeName IsNot Nothing AndAlso parentObjectTypeName.EndsWith(GetType(Grader).Name) Then
+                    .GraderId = parID : .PackrunId = childValue
+                Else
+                    .PackrunId = parID : .GraderId = childValue
+                End If
                 If RecordExists(filterArgs) Then
                     ' EnforceDelete is left True on this object after the loop. A later
                     ' DeleteRecord or GetDeleteFilterArguments call on the same instance also runs

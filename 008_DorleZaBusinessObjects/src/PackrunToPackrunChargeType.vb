@@ -432,6 +432,8 @@ Imports System.Runtime.Serialization
             For intCount As Integer = 0 To unCheckedValues.Length - 1
                 Dim loc_Id As Integer = CInt(unCheckedValues(intCount))
                 .ClearFilterParameters()
+                .PackrunId = parentRecordId
+                .PackrunChargeTypeId = loc_Id
                 If RecordExists(loc_CheckedArgs) Then
                     ' EnforceDelete stays True on this instance after the loop. That changes
                     ' later DeleteRecord and delete-filter behaviour on the same object.

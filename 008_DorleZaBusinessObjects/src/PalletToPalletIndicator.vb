@@ -526,6 +526,8 @@ Imports System.Text
             For Item As Integer = 0 To unCheckedValues.Length - 1
                 Dim unCheckedId As Integer = unCheckedValues(Item)
                 .ClearFilterParameters()
+                .PalletId = parentPalletId
+                .PalletIndicatorId = unCheckedId
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim mr As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -718,6 +718,7 @@ Partial Public Class PaymentAccount
                 ' AN IMPORTANT  difference for deleting, each statement between the .ClearFilterParamters and 
                 ' RecordExists(...) method must add a filter and NOT override, BUT must not call DeleteChildren()
                 ' for any non-related dependent-child records.
+                .Id() = relId
 
                 If RecordExists(filterArgs) Then
 

@@ -484,6 +484,8 @@ Public Class PaymentPoolToPaymentPoolPivotOption
           For i As Integer = 0 To unCheckedValues.Length - 1
             Dim iFilterValue As Integer = CInt(unCheckedValues(i))
             .ClearFilterParameters()
+            .PaymentPoolId("=") = iParentId
+            .PaymentPoolPivotOptionId("=") = iFilterValue
             If RecordExists(datFilterArgs) Then
               Me.EnforceDelete = True
               Dim oRes As Torvovia.Interfaces.IMethodResult = Me.DeleteRecordsByFilterArguments(datFilterArgs, False, True)

@@ -634,6 +634,7 @@ Public Class Printer
 
 
                 .ClearFilterParameters()
+                .Id() = iUnChecked
 
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True

@@ -397,6 +397,7 @@ Imports System.Text
                     For i = 0 To unCheckedValues.Length - 1
                         Dim idCurrentSelected As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id() = idCurrentSelected
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim deleteResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True) 'Delete with safeguards.

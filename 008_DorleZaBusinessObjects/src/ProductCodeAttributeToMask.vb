@@ -634,6 +634,8 @@ Public Class ProductCodeAttributeToMask
                     For i = 0 To unCheckedValues.Length - 1
                         Dim unSelectId As Integer = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .ProductCodeMaskId("=") = id
+                        .ProductCodeAttributeId("=") = unSelectId
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             Dim result = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -501,6 +501,7 @@ Public Class ProductExternalMapping
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedValue As Integer = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id = unCheckedValue
 
                         If RecordExists(existsFilterARgs) Then     ' link found - so delete it
                             EnforceDelete = True        ' ensure record actually deleted

@@ -814,6 +814,11 @@ Partial Public Class ProductToCustomer
             For index As Integer = 0 To unCheckedValues.Length - 1
                 Dim currentId As Integer = CInt(unCheckedValues(index))
                 .ClearFilterParameters()
+                If parentObjectTypeName IsNot Nothing AndAlso parentObjectTypeName.EndsWith(GetType(Customer).Name) Then
+                    .CustomerId("=") = iParentId : .ProductId("=") = currentId
+                Else
+                    .ProductId("=") = iParentId : .CustomerId("=") = currentId
+                End If
                 If Me.RecordExists(filterArgs) Then
                     Me.EnforceDelete = True
                     returnValue = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -484,6 +484,8 @@ Public Class ProductToIdentifyingTag
           For iIndex As Integer = 0 To unCheckedValues.Length - 1
             Dim value As Integer = CInt(unCheckedValues(iIndex))
             .ClearFilterParameters()
+            .ProductId() = parentIdValue
+            .IdentifyingTagId() = value
             If RecordExists(oFilterArgs) Then
               EnforceDelete = True
               result1 = DeleteRecordsByFilterArguments(oFilterArgs, False, True)

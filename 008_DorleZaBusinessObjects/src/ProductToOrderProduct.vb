@@ -629,6 +629,8 @@ Public Class ProductToOrderProduct
        For i As Integer = 0 To CInt(unCheckedValues.Length - 1)
          Dim id As Integer = CInt(unCheckedValues(i))
          .ClearFilterParameters()
+         .ProductId = intParentId
+         .OrderProductId = id
          If RecordExists(args) = True Then
            EnforceDelete = True
            Dim r As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)

@@ -663,6 +663,8 @@ Public Class ProductToPalletTypeFacilityToMaterialSet
                     For i = 0 To unCheckedValues.Length - 1
                         checkedId = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .ProductToPalletTypeId() = Id
+                        .FacilityId() = checkedId
                         If RecordExists(filterArgs) Then
 
                             '' Delete it

@@ -674,6 +674,8 @@ Public Class ProductionPlanTemplateToGrader
                 Dim value As Integer = unCheckedValues(i)
                 'See if record exists
                 args.ClearFilterParameters()
+                args.ProductionPlanTemplateId("=") = deleteForeignKeyValue
+                args.GraderId("=") = value
                 'If record does exists then delete it
                 If RecordExists(args) = True Then
                     ' EnforceDelete is not reset afterwards, so later DeleteRecord and

@@ -469,6 +469,8 @@ Public Class ProductionPlanToGrader
                     For i = 0 To unCheckedValues.Length - 1
                         itemId = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .ProductionPlanId("=") = CInt(parentId)
+                        .GraderId("=") = itemId
                         If RecordExists(fa) Then
                             ' EnforceDelete stays True on this instance after the loop and
                             ' affects later deletes made through it.

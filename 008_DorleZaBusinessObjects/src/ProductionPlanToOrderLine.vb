@@ -317,6 +317,8 @@ Public Class ProductionPlanToOrderLine
             For i = 0 To unCheckedValues.Length - 1
                 deletedId = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .ProductionPlanId() = searchId
+                .OrderLineId() = deletedId
                 If Me.RecordExists(filterArgs) Then
                     Me.EnforceDelete = True
                     Dim result = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -665,6 +665,8 @@ Public Class SeedBatchToPicker
                         '## DELETE
                         '
                         .ClearFilterParameters()
+                        .SeedBatchId = id
+                        .PickerId = objectId
                         If RecordExists(filterArgs) Then
                             '
                             '## DELETE THE PARENT - ENFORCE DELETE: DELETE ALL CHILDREN TOO

@@ -562,6 +562,8 @@ Inherits BaseBusinessClass
             Dim iChildId = CInt(unCheckedValues(iUnChecked))
 
             .ClearFilterParameters()
+            .TemperatureSetId("=") = iParentId
+            .TemperatureTypeId("=") = iChildId
 
             'Now Look for Existing Record in table
             If RecordExists(filterArgs) Then

@@ -523,6 +523,8 @@ Public Class TemplateGraderSetupToGrader
                 DoWhenDeleted = unCheckedValues(i)
 
                 .ClearFilterParameters()
+                .TemplateGraderSetupId("=") = lParentId
+                .GraderId("=") = DoWhenDeleted
                 If RecordExists(fArgs) Then
 
                     ' EnforceDelete stays True on this instance after the loop, so later

@@ -1018,7 +1018,7 @@ Public Class BatchMarket
                 Dim mmr As New MethodResult
 
                 ' On the data-service path the delete is done remotely, with EnforceDelete passed
-                ' along. Broadcast uses this object's ID rather than the value argument.
+                ' along. Broadcast uses the value argument.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mmr.ErrorMessage) = True Then
                     If broadCastEvents Then
                         '-- Tell all other clients that this object has been changed/added so they can refresh (if applicable)

@@ -787,7 +787,7 @@ Partial Public Class CreditType
             Case ISystemArguments.ClientTypeIndex.Server, ISystemArguments.ClientTypeIndex.WcfServer
                 Dim oRetProvider As New MethodResult
                 ' The provider receives EnforceDelete as well as ignoreWarnings. Broadcast
-                ' sends ID, not value.
+                ' sends value.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, oRetProvider.ErrorMessage) Then
                     If broadCastEvents Then [Broadcast](IObjectEvents.zalbeRexAction.Deleted, value)
                     oRetProvider.Result = IMethodResult.MethodResultStatus.Success

@@ -1143,8 +1143,8 @@ Public Class CustomFileFormatMappingExportField
                 DeleteRecordAudit()
 
                 If broadCastEvents Then
-                    ' The local path broadcasts the ID that was passed in, while the remote
-                    ' path broadcasts Me.ID.
+                    ' The local path broadcasts the ID that was passed in, as does the remote
+                    ' path.
                     Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                 End If
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)

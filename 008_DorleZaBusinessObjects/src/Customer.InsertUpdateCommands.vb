@@ -323,7 +323,7 @@ Partial Public Class Customer
 
 
         ' Mobile clients do not use the SQL path below; the data provider performs the delete and
-        ' fills oResult.ErrorMessage. The broadcast here sends ID rather than value.
+        ' fills oResult.ErrorMessage. The broadcast here sends value.
         If mSysArgs.ClientType = Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.DotNetMobile OrElse mSysArgs.ClientType = Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.UWPMobile Then
             Dim oResult As IMethodResult = New MethodResult()
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, oResult.ErrorMessage) Then

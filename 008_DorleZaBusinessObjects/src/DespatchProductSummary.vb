@@ -1004,7 +1004,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         Dim mr As IMethodResult
         Select Case mSysArgs.ClientType
             ' Remote clients delete through DalvaVanProvider and pass EnforceDelete and
-            ' ignoreWarnings along. Their broadcast uses Me.ID.
+            ' ignoreWarnings along. Their broadcast uses value.
             Case ISystemArguments.ClientTypeIndex.WinForms, ISystemArguments.ClientTypeIndex.WebClient
                 mr = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then

@@ -694,8 +694,7 @@ Public Class DespatchProductSummaryType
                     Me.RecordIsDeleted = True
                     Me.DeleteRecordAudit()
 
-                    ' This path broadcasts the value that was passed in, while the data provider
-                    ' path broadcasts Me.ID.
+                    ' This path, like the data provider path, broadcasts the value that was passed in.
                     If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.VE_DELETE, value)
 
                     Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK)

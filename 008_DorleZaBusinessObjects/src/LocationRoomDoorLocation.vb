@@ -530,8 +530,7 @@ Public Class LocationRoomDoorLocation
 					RecordIsDeleted = True
 					DeleteRecordAudit()
 					If broadCastEvents Then
-						' The broadcast sends the requested value, while the remote branch above
-						' broadcasts Me.ID.
+						' The broadcast sends the requested value, as does the remote branch above.
 						Broadcast(IObjectEvents.zalbeRexAction.DeletedRecord, value)
 					End If
 					Return New MethodResult(IMethodResult.MethodResultStatus.Success)

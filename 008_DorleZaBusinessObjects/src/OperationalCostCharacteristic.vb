@@ -863,8 +863,8 @@ Public Class OperationalCostCharacteristic
 
     ''' <summary>
     ''' The 0 check uses Equals on the boxed value, so only an Integer 0 is rejected here. The
-    ''' thin and WebApi paths delegate to the data provider and broadcast the current ID rather
-    ''' than value. The rich-client path loads the record into this instance, replacing its
+    ''' thin and WebApi paths delegate to the data provider and broadcast value. The rich-client
+    ''' path loads the record into this instance, replacing its
     ''' current row.
     ''' </summary>
     Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As IMethodResult

@@ -705,10 +705,10 @@ Public Class OrderImportFormat
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
                     If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
-                        'SQL 2008 Running, this is the code for FK constraint violation
+                        'This is the code for FK constraint violation
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
-                        'Either the SQL Server is 2005 and earlier or it is not a Constraint Error 
+                        'It is not a Constraint Error 
                         Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)
                     End If
                 End Try

@@ -976,7 +976,7 @@ Partial Public Class PackrunInvoiceThroughputLine
         End If
 
         ' Desktop clients hand deletion entirely to DalvaVanProvider. The broadcast there uses
-        ' ID, while the path below uses value.
+        ' value, as does the path below.
         Select Case mSysArgs.ClientType
             Case iSystemArguments.ClientTypeIndex.WinCommFoundationClient, iSystemArguments.ClientTypeIndex.WebDesktop
                 Dim rtnVal As New MethodResult

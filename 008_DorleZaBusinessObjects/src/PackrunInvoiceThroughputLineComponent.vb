@@ -641,8 +641,7 @@ Imports System.ComponentModel.DataAnnotations
                     'success - so enter audit record
                     RecordIsDeleted = True
                     DeleteRecordAudit()
-                    ' The local path broadcasts the key that was passed in. The provider path
-                    ' broadcasts ID.
+                    ' The local path broadcasts the key that was passed in, as does the provider path.
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch myException As Exception

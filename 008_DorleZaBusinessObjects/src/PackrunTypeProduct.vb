@@ -757,8 +757,7 @@ Public Class PackrunTypeProduct
             RecordIsDeleted = True
             DeleteRecordAudit()
             If broadCastEvents Then
-                ' This path broadcasts the value passed in, while the ASP.NET path broadcasts
-                ' ID.
+                ' This path broadcasts the value passed in, as does the ASP.NET path.
                 Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
             End If
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)

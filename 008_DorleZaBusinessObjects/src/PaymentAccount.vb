@@ -998,8 +998,7 @@ Partial Public Class PaymentAccount
             If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso _
                CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
 
-                ' ...Yes ForeignKey violation first occured in .NET v2.0, other versions of .NET will 
-                ' have a different number, hhhmmmmmm.
+                ' ...Yes ForeignKey violation. 
 
                 Return (New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex))
 

@@ -1039,8 +1039,7 @@ Public Class PaymentMethod
                     RecordIsDeleted = True
                     DeleteRecordAudit()
 
-                    ' The local path broadcasts the passed value, while the remote path above
-                    ' broadcasts ID.
+                    ' The local path broadcasts the passed value, as does the remote path above.
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 
                     Return New MethodResult(MethodResultStatus.Successful)

@@ -956,8 +956,7 @@ Public Class ProductCodeFieldType
                     'Audit Record - Only needed for hard delete
                     DeleteRecordAudit()
 
-                    ' Here the broadcast carries the value passed in; the mobile branch broadcasts
-                    ' the buffer's ID instead.
+                    ' Here, as in the mobile branch, the broadcast carries the value passed in.
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.softDELETE, value)
 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Pass)

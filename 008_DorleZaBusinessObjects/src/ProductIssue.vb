@@ -1346,8 +1346,7 @@ Public Class ProductIssue
                 Dim success As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage)
                 If success Then
                     If broadCastEvents Then
-                        ' In this branch the broadcast carries this object's ID, which need
-                        ' not equal value. The local branch below broadcasts value.
+                        ' In this branch the broadcast carries value, as does the local branch below.
                         Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success

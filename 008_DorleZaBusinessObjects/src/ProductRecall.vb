@@ -880,8 +880,7 @@ Public Class ProductRecall
                     DeleteRecordAudit()
 
                     If broadCastEvents Then
-                        ' This branch broadcasts the key passed in. The provider branch above
-                        ' broadcasts this instance's ID.
+                        ' This branch broadcasts the key passed in, as does the provider branch above.
                         Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
 

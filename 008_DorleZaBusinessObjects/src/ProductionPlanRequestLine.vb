@@ -1199,8 +1199,8 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
   Select Case mSysArgs.ClientType
     Case ISystemArguments.ClientTypeIndex.Service, ISystemArguments.ClientTypeIndex.WinServer
       Dim saveResult As IMethodResult = New MethodResult()
-      ' The Service path passes EnforceDelete through to the provider and broadcasts ID, while
-      ' the local path broadcasts the value that was passed in.
+      ' The Service path passes EnforceDelete through to the provider and, like the local
+      ' path, broadcasts the value that was passed in.
       If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, enforceDelete, saveResult.ErrorMessage) Then
         If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
         saveResult.Result = IMethodResult.MethodResultStatus.Success

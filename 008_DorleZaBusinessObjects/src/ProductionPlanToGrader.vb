@@ -610,8 +610,7 @@ Public Class ProductionPlanToGrader
                     result = New Torvovia.Core.MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
                         If broadCastEvents Then
-                            ' This path broadcasts Me.ID, the id held by this instance, which
-                            ' is not necessarily value.
+                            ' This path broadcasts value, the id that was passed in.
                             Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.DELETE, value)
                         End If
                         result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success

@@ -813,8 +813,7 @@ Public Class SalesBoardLayout
             DeleteRecordAudit()
 
             If broadCastEvents Then
-                ' The broadcast carries the id that was passed in. The rich/thin path above
-                ' broadcasts ID instead.
+                ' The broadcast carries the id that was passed in, as does the rich/thin path above.
                 Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.eDelete, value)
             End If
 

@@ -963,8 +963,8 @@ Public Class SecurityGroupFunctionality
                     DeleteRecordAudit()
 
                     If broadCastEvents Then
-                        ' The local branch broadcasts the id that was passed in, while the
-                        ' remote branch broadcasts Me.ID.
+                        ' The local branch broadcasts the id that was passed in, as does the
+                        ' remote branch.
                         Broadcast(IObjectEvents.zalbeRexAction.saDelete, value)
                     End If
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)

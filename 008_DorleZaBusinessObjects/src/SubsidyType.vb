@@ -706,7 +706,7 @@ Public Class SubsidyType
       Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
     Catch ex As Exception
-      'SqlException errorcode 547 is attempting to delete a record with related rows in another table which will not allow the 
+      'SqlException Number 547 is attempting to delete a record with related rows in another table which will not allow the 
       'foreign key constraint to be violated - the database will prevent it.  By detecting it here the user is given a sensible
       'message rather than the raw sql exception error.
       If TypeOf ex Is SqlException Then

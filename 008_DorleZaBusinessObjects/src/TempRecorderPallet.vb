@@ -685,7 +685,7 @@ Public Class TempRecorderPallet
             Return New MethodResult(IMethodResult.MethodResultStatus.Warning, "Unable to delete " & ClassNameAsWords & " & record where TempRecorderPalletId has not been specified.")
         End If
         Select Case mSysArgs.ClientType
-            ' The remote path broadcasts the current object's ID, while the local path broadcasts
+            ' Both the remote and the local path broadcast
             ' the value passed in.
             Case ISystemArguments.ClientTypeIndex.MVC, ISystemArguments.ClientTypeIndex.Silverlight
                 ' Call the Dataprovider to perform the work

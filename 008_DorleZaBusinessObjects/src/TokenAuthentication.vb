@@ -706,8 +706,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
         Dim obj1Id As Integer
         ' The parent ID and each checked or unchecked value are read into obj1Id. The filter
-        ' cleared inside each loop is what RecordExists and DeleteRecordsByFilterArguments
-        ' receive.
+        ' is cleared inside each loop; the unchecked loop then sets its Id to obj1Id.
         obj1Id = parentId
         Dim FilterArgs As New FilterArguments
         With FilterArgs

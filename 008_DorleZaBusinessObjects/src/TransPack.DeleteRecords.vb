@@ -199,7 +199,7 @@ Partial Public Class TransPack
                 'IMPORTANT : When adding calls to WinApps & Wep Service make sure ignoreWarnings = True and that all error and warning messages are passed back to the calling client
                 Dim res As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, res.ErrorMessage) Then
-                    ' This path broadcasts ID. The local path below broadcasts the value passed
+                    ' This path, like the local path below, broadcasts the value passed
                     ' in.
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeletedRecord, value)
                     res.Result = IMethodResult.MethodResultStatus.Complete

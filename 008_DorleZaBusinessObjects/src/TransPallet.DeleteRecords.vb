@@ -155,7 +155,7 @@ Partial Public Class TransPallet
                 Dim myMethodResult As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myMethodResult.ErrorMessage) Then
                     If broadCastEvents = True Then
-                        ' This branch broadcasts this object's ID, while the direct branch
+                        ' This branch, like the direct branch,
                         ' broadcasts the value passed in.
                         Broadcast(IObjectEvents.zalbeRexAction.rs_Action_Delete, value)
                     End If

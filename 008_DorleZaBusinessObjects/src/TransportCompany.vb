@@ -1289,8 +1289,8 @@ Public Class TransportCompany
 
         Select Case mSysArgs.ClientType
             ' Local and Remote clients hand the delete, including the EnforceDelete flag, to the
-            ' data provider. On this path the broadcast sends Me.ID, while the direct path
-            ' broadcasts the value passed in.
+            ' data provider. On this path the broadcast sends the value passed in, as does the
+            ' direct path.
             Case ISystemArguments.ClientTypeIndex.Local, ISystemArguments.ClientTypeIndex.Remote
                 Dim myResult As IMethodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myResult.ErrorMessage) Then

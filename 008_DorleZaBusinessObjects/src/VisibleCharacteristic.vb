@@ -932,7 +932,7 @@ Public Class VisibleCharacteristic
 
                 Catch ex As Exception
 
-                    'SQL 2008 has given me a new special error code for a foreign key error now '547'
+                    '547 is SQL Server's error number for a foreign key error
                     If TypeOf (ex) Is SqlClient.SqlException Then
                         ' Only this error code is turned into the foreign-key message; every other
                         ' exception gets the generic delete message.

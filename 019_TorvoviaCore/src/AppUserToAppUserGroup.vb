@@ -702,8 +702,7 @@ Partial Public Class AppUserToAppUserGroup
             Me.RecordIsDeleted = True
             DeleteRecordAudit()
             If broadCastEvents Then
-                ' The local path broadcasts the requested key, while the remote path
-                ' broadcasts Me.ID.
+                ' The local path broadcasts the requested key, as does the remote path.
                 Broadcast(soAction, value)
             End If
             Return New MethodResult(IMethodResult.MethodResultStatus.Complete)

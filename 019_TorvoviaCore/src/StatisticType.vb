@@ -687,8 +687,8 @@ Partial Public Class StatisticType
             If broadCastEvents Then Me.Broadcast(nSoft, value)
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch db As Exception
-            ' Every SqlException carrying this Number is reported through the foreign-key
-            ' message, whatever its number.
+            ' A SqlException carrying this Number is reported through the foreign-key
+            ' message.
             If TypeOf (db) Is SqlException AndAlso DirectCast(db, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(db.Message), db)
             Else

@@ -11,10 +11,11 @@ Public Class DorleZaDatabaseTests
 
     Private Shared ReadOnly _app As CoreApplication = New CoreApplication(
         $"Data Source=127.0.0.1,1433;Initial Catalog=DorleZaTest{Guid.NewGuid().ToString("N").Substring(0, 8)};User ID=sa;Password=sa", False)
+    Private Shared ReadOnly _installed As New Lazy(Of IMethodResult)(Function() DorleZaApplication.InstallAndRegister(_app.SysArgs))
 
     <Fact>
     Public Sub TheModuleInstallsTheBusinessTablesOnceAndItsObjectsSaveAndReadBack()
-        Assert.Equal(IMethodResult.MethodResultStatus.Success, DorleZaApplication.InstallAndRegister(_app.SysArgs).Result)
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, _installed.Value.Result)
         DorleZa.ApplicationLogic.NotificationHandlers.NotificationRegistry.Register(_app)
         _app.SysArgs.AppUserId = 1
         Dim db = CType(_app.SysArgs, IDalvaVanbase).Db
@@ -59,6 +60,22 @@ Public Class DorleZaDatabaseTests
         Assert.Equal(IMethodResult.MethodResultStatus.Success, reread.OpenRecord(palletId).Result)
         Assert.Equal("120000001", reread.PalletNumber)
         Assert.Equal("PH1", reread.Facility.FacilityCode)
+    End Sub
+
+    <Fact>
+    Public Sub UncheckingAValueInACheckedListDeletesThatRecordAlone()
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, _installed.Value.Result)
+        _app.SysArgs.AppUserId = 1
+        Dim ids As Integer() = {"R1", "R2"}.Select(Function(code)
+                                                     Dim reason As New AdjustmentReason(_app.SysArgs) With {.AdjustmentReasonCode = code, .AdjustmentReasonDescription = code}
+                                                     Dim saved As IMethodResult = reason.SaveRecord()
+                                                     Assert.True(saved.Result = IMethodResult.MethodResultStatus.Success, saved.ErrorMessage & saved.ToValidationString())
+                                                     Return CInt(reason.ID)
+                                                 End Function).ToArray()
+        Dim result = New AdjustmentReason(_app.SysArgs).SaveCheckedListData(Nothing, "", 0, New Object() {}, New Object() {ids(0)}, Nothing)
+        Assert.True(result.Result = IMethodResult.MethodResultStatus.Success, result.ErrorMessage)
+        Assert.False(New AdjustmentReason(_app.SysArgs).RecordExists(ids(0)))
+        Assert.True(New AdjustmentReason(_app.SysArgs).RecordExists(ids(1)))
     End Sub
 
 End Class

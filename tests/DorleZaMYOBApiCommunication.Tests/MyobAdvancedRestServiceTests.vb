@@ -109,6 +109,8 @@ Public Class MyobAdvancedRestServiceTests
             Using svc = SignIn(api)
                 Assert.False(New MyobSalesInvoiceHandler().Create(svc, New MyobAdvancedJson_SalesInvoice(), invErr).IsSuccessStatusCode)
                 Assert.False(New MyobGrowerPaymentHandler().Create(svc, New MyobAdvancedJson_GrowerPayment(), billErr).IsSuccessStatusCode)
+                ' An update that can't be sent is a failure too, not a blank OK.
+                Assert.False(svc.AuthenticatedPatch("http://127.0.0.1:1/", New MyobAdvancedJson_SalesInvoice()).IsSuccessStatusCode)
             End Using
             Assert.StartsWith("Error creating Sales Invoice: ", invErr)
             Assert.EndsWith(vbCrLf & "An error has occurred." & vbCrLf & "'ReferenceNbr' cannot be empty.", invErr)

@@ -20,6 +20,7 @@ Public Class ScaleFrameTests
         ' 7: "+00012.5kg" after the last comma; negative, overload, other units and empty are invalid.
         Dim andScale As New ANDScale()
         Reads(andScale, "ST,+00012.5kg" & vbCrLf, True, 12.5)
+        Reads(andScale, "ST,+00012.5kg" & vbLf, True, 12.5)
         Reads(andScale, "ST,-00001.2kg" & vbCrLf, False, 0)
         Reads(andScale, "OL,+9999999E+19" & vbCrLf, False, 0)
         Reads(andScale, "ST,+00012.5lb" & vbCrLf, False, 0)

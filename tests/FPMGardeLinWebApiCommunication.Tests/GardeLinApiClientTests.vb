@@ -116,6 +116,7 @@ Public Class GardeLinApiClientTests
         Dim errMsg = ""
         Assert.Null(New PackSummaryHandler().ExportPackSummaries(New PackSummaryExportDataJson(), helper, errMsg))
         Assert.StartsWith("Error exporting pack summaries: BadRequest: ", errMsg)
+        Assert.Equal(Status.Failed, WebApiRequestHandler.UpdateRequest(helper, "S1", New WebApiRequestJson With {.Reference = "T1"}).Result)
     End Sub
 
     <Fact>

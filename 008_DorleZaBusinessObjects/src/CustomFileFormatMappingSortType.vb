@@ -615,7 +615,7 @@ Public Class CustomFileFormatMappingSortType : Inherits BaseBusinessClass
                 If Not mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, m.ErrorMessage) Then
                     m.Result = IMethodResult.MethodResultStatus.[Error]
                 Else
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                     m.Result = IMethodResult.MethodResultStatus.Success
                 End If
                 Return m

@@ -839,7 +839,7 @@ Public Class CustomPalletCardReportFormat
                 If Not mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myMethodResult.ErrorMessage) Then
                     myMethodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Error
                 Else
-                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     myMethodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 End If
                 Return myMethodResult

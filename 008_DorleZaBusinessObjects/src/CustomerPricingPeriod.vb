@@ -631,7 +631,7 @@ Public Class CustomerPricingPeriod
                 If Not mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, clientMethodResult.ErrorMessage) Then
                     clientMethodResult.Result = IMethodResult.MethodResultStatus.DbError
                 Else
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, value)
                     clientMethodResult.Result = IMethodResult.MethodResultStatus.OK
                 End If
                 Return clientMethodResult

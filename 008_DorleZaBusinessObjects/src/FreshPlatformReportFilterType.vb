@@ -762,7 +762,7 @@ Public Class FreshPlatformReportFilterType
                 With outcomeResult
                     If CType(mSysArgs.DalvaVanProvider, IDalvaVanProvider).DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, ID)
+                            Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, value)
                         End If
                         .Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful
                     Else

@@ -653,9 +653,8 @@ Public Class GardeLinApiConnectionPackSummaryCharacteristic
                 With result
                     With mSysArgs.DalvaVanProvider
                         If .DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) = True Then
-                            ' The broadcast uses ID, the object's current key, while the local
-                            ' branch below broadcasts the value passed in.
-                            If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                            ' The broadcast uses the value passed in, as the local branch below does.
+                            If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                             result.Result = IMethodResult.MethodResultStatus.Success
                         Else
                             result.Result = IMethodResult.MethodResultStatus.Failure

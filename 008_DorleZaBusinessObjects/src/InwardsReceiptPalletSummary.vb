@@ -643,10 +643,10 @@ RadPropertyKey(InwardsReceiptPalletSummary.TABLE_NAME, "PalletTypeId"),
             Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.WebService
                 Dim myMthResult As New MethodResult
                 With mSysArgs.DalvaVanProvider
-                    ' For remote clients EnforceDelete is passed through to the provider, and ID
-                    ' is broadcast only on success.
+                    ' For remote clients EnforceDelete is passed through to the provider, and the
+                    ' value is broadcast only on success.
                     If .DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myMthResult.ErrorMessage) Then
-                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         myMthResult.Result = IMethodResult.MethodResultStatus.Success
                     Else
                         myMthResult.Result = IMethodResult.MethodResultStatus.Error

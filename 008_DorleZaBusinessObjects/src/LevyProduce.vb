@@ -679,7 +679,7 @@ System.ComponentModel.DataAnnotations.UIHint("HiddenInput")>
 					rval.Result = IMethodResult.MethodResultStatus.DBError
 				Else
 					If broadCastEvents Then
-						Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+						Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 					End If
 					rval.Result = IMethodResult.MethodResultStatus.Success
 				End If

@@ -617,7 +617,7 @@ Imports Torvovia.Interfaces
                     mr2.Result = IMethodResult.MethodResultStatus.ERRORINCLIENT
                 Else
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.DELETE, ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                     End If
                     mr2.Result = IMethodResult.MethodResultStatus.SUCCESS
                 End If

@@ -632,7 +632,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         End If
 
         If broadCastEvents Then
-          Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, ID)
+          Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, value)
         End If
 
         obj.Result = IMethodResult.MethodResultStatus.OK

@@ -633,7 +633,7 @@ Imports DorleZa.Interfaces
                        res.Result = IMethodResult.MethodResultStatus.ValidationFailure
                    Else
                        If broadCastEvents Then
-                           Broadcast(IObjectEvents.zalbeRexAction.rDelete, ID)
+                           Broadcast(IObjectEvents.zalbeRexAction.rDelete, value)
                        End If
                        res.Result = IMethodResult.MethodResultStatus.OK
                    End If

@@ -573,7 +573,7 @@ Public Class PaymentPoolGrade
                     Return mrServer
                 End If
                 If broadCastEvents Then
-                    Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                 End If
                 mrServer.Result = IMethodResult.MethodResultStatus.Successful
                 Return mrServer

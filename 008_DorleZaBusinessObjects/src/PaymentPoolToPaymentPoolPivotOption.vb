@@ -626,7 +626,7 @@ Public Class PaymentPoolToPaymentPoolPivotOption
         If Not mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, res.ErrorMessage) Then
           res.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Error
         Else
-          If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, ID)
+          If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
           res.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
         End If
         Return (res)

@@ -671,7 +671,7 @@ Public Class PricingPeriodType
                     Return res
                 Else
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
 
                     res.Result = IMethodResult.MethodResultStatus.Success

@@ -972,7 +972,7 @@ Public Class PrintingAreaTileSize
           methodResult.Result = CType(10, IMethodResult.MethodResultStatus)
         Else
           If broadCastEvents Then
-            Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+            Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           End If
           methodResult.Result = IMethodResult.MethodResultStatus.Successful
         End If

@@ -873,7 +873,7 @@ Public Class ProductToPalletTypeFacilityToMaterialSet
                 Else
                     If broadCastEvents Then
                         '' Notify all the controls
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                     Return result

@@ -644,7 +644,7 @@ Public Class PurchaseOrderHandlingUnitSummary : Inherits BaseBusinessClass
 					deleteResult.Result = IMethodResult.MethodResultStatus.BusinessException
 				Else
 					If broadCastEvents Then
-						Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+						Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 					End If
 					deleteResult.Result = IMethodResult.MethodResultStatus.Success
 				End If

@@ -730,7 +730,7 @@ Select Case mSysArgs.ClientType
                     _DeleteRecordResult.Result = IMethodResult.MethodResultStatus.Failed
                 Else
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     _DeleteRecordResult.Result = IMethodResult.MethodResultStatus.Successful
                 End If

@@ -540,7 +540,7 @@ Imports Torvovia.Interfaces
           Return myRtn
         End If
         If broadCastEvents Then
-          Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, ID)
+          Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
         End If
         myRtn.Result = IMethodResult.MethodResultStatus.Successful
         Return myRtn

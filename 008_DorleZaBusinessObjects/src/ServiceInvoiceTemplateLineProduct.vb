@@ -608,7 +608,7 @@ Imports System.ComponentModel
 					Return methodResult
 				End If
 				If broadCastEvents Then
-					Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+					Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
 				End If
 				methodResult.Result = IMethodResult.MethodResultStatus.Good
 				Return methodResult

@@ -466,7 +466,7 @@ Public Class StockTakeGroup
                     methodResult.Result = IMethodResult.MethodResultStatus.SystemError
                     Return methodResult
                 End If
-                If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                 methodResult.Result = IMethodResult.MethodResultStatus.Successful
                 Return methodResult
 

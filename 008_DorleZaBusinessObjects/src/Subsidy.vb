@@ -892,7 +892,7 @@ Imports System.Reflection
                                                         ) = True
                         ) Then
                         If (broadCastEvents = True) Then
-                            Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         End If
                         clientResult.Result = IMethodResult.MethodResultStatus.Success
                     Else

@@ -54,6 +54,18 @@ Public Class QueuedDespatchAndPaymentTests
     End Sub
 
     <Fact>
+    Public Sub ASeasonsRunListsTheExportedDespatchesOfThatSeason()
+        Dim seasonId = Db.Insert("Season", "SeasonCode", "S25")
+        Dim batchId = Db.Insert("Batch", "BatchCode", "B2", "PlantingId", Db.Insert("Planting", "SeasonId", seasonId))
+        Dim palletId = Db.Insert("Pallet", "PalletNumber", "900002")
+        Db.Insert("PalletLine", "PalletId", palletId, "BatchId", batchId, "Quantity", 1D, "Weight", 10D)
+        Dim despatchId = Db.Insert("Despatch", "DespatchRef", "D2", "OrderID", Db.Insert("Order", "OrderTypeID", 1), "Exported", 1)
+        Db.Insert("DespatchPallet", "DespatchId", despatchId, "PalletId", palletId)
+
+        Assert.Contains(despatchId, New Despatch(Db.SysArgs).GetDespatchIdsForProfitAndLossCalculation(Torvovia.Interfaces.Constants.EmptyDateValue, seasonId))
+    End Sub
+
+    <Fact>
     Public Sub ARunRefusedAsBusyLeavesTheRunningCalculationsFlagSet()
         Registry.AppReg(Db.SysArgs).StoredCostCalculationInProgress = True
         Try

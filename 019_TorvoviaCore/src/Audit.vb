@@ -548,6 +548,7 @@ Partial Public Class Audit
 
 						'Ensure record is not in database for unchecked values
 						.ClearFilterParameters()
+						.Id = value
 						If RecordExists(filterArgs) = True Then
 							EnforceDelete = True
 							Dim myMethodResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -791,6 +791,7 @@ Partial Public Class EmailBacklog
             For i = 0 To unCheckedValues.Length - 1
                 Dim value As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = value
 
                 If RecordExists(fArgs) Then
 

@@ -466,6 +466,7 @@ Private Const LIST_SQL_ORDER_BY As String = " ORDER BY EmailBacklogId"
                 newRecordId = CInt(unCheckedValues(i))
 
                 .ClearFilterParameters()
+                .Id = newRecordId
 
                 If Me.RecordExists(filterArgs) Then
                     Me.EnforceDelete = True

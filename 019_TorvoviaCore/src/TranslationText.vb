@@ -440,6 +440,7 @@ Partial Public Class TranslationText
             For i = 0 To unCheckedValues.Length - 1
                 Dim uncheckedId As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = uncheckedId
                 If Me.RecordExists(filterArgs) Then
 
                     EnforceDelete = True

@@ -97,6 +97,20 @@ Public Class ImportJobTests
     End Sub
 
     <Fact>
+    Public Sub APrimaryFormatThatChildFormatsNameCanStillBeEdited()
+        Dim primary = NewFormat("PRIMARY", CustomFileFormatFileType.CustomFileFormatFileTypeIndex.Csv, "Alt Pallet No")
+        Dim child = NewFormat("CHILD", CustomFileFormatFileType.CustomFileFormatFileTypeIndex.Csv, "Alt Pallet No")
+        child.PrimaryFileId = CInt(primary.ID)
+        child.SaveRecord().ThrowIfError()
+
+        Dim reopened As New CustomFileFormat(_sysArgs)
+        reopened.OpenRecord(primary.ID).ThrowIfError()
+        reopened.CustomFileFormatDescription = "Primary, renamed"
+        Dim saved = reopened.SaveRecord()
+        Assert.True(saved.IsSuccessful, saved.ErrorMessage & saved.ToValidationString())
+    End Sub
+
+    <Fact>
     Public Sub ABrarovanOrderFileWritesTheOrderItsDespatchAndLinesOnceForTheCustomer()
         For Each statement In {
             "INSERT INTO [dbo].[CustomerGroup] ([CustomerGroupCode]) VALUES ('BRAR')",

@@ -634,6 +634,7 @@ Public Class AccountingBranch
 
 
                         .ClearFilterParameters()
+                        .Id() = accountsAssignedId
 
                         ' Test add:
                         ' Add assigned accounts to claim when  the link does not already exist
@@ -659,6 +660,7 @@ Public Class AccountingBranch
 
                         accountsAssignedId = CType(accountsAssignedId, Integer)
                         .ClearFilterParameters()
+                        .Id() = accountsAssignedId
 
                         If Me.RecordExists(accountsFilterArgs) Then
                             Me.EnforceDelete = True
@@ -874,7 +876,7 @@ Public Class AccountingBranch
                     Dim localMethResult As New MethodResult
                     If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, localMethResult.ErrorMessage) Then
                         If broadCastEvents Then
-                            Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                            Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         End If
 
                         localMethResult.Result = IMethodResult.MethodResultStatus.Successful
@@ -948,7 +950,7 @@ Public Class AccountingBranch
 
                         If TypeOf ex Is System.Data.SqlClient.SqlException Then
                             Dim sqlEx As System.Data.SqlClient.SqlException = DirectCast(ex, System.Data.SqlClient.SqlException)
-                            If sqlEx.ErrorCode = -2146232060 Then
+                            If sqlEx.Number = 547 Then
                                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                             End If
                         End If

@@ -510,6 +510,7 @@ Imports System.ComponentModel.DataAnnotations
             Dim value As Integer = CInt(unCheckedValues(iCount))
             With mvarFilterArgs
                 .ClearFilterParameters()
+                .Id = value
             End With
 
             'remove row if one exists
@@ -671,7 +672,7 @@ Imports System.ComponentModel.DataAnnotations
                 ' EnforceDelete travels with the request so the provider applies the same rule
                 ' as the local path.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.DELETE, ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                     providerResult.Result = IMethodResult.MethodResultStatus.Complete
                 Else
                     providerResult.Result = IMethodResult.MethodResultStatus.NoDataProviderSet
@@ -687,11 +688,11 @@ Imports System.ComponentModel.DataAnnotations
             ' The stored DeletedDate is compared with the server's date, so the outcome does
             ' not depend on the client clock. Both sides of the And are evaluated, so the
             ' server date is always fetched. This test runs before the open result is checked.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If deleteResult.Result <> IMethodResult.MethodResultStatus.Complete Then
+                Return deleteResult
+            ElseIf DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 'The Record is already deleted and delete is not enforced
                 Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
-            ElseIf deleteResult.Result <> IMethodResult.MethodResultStatus.Complete Then
-                Return deleteResult
             End If
 
             '2. Check DeleteOK
@@ -726,7 +727,7 @@ Imports System.ComponentModel.DataAnnotations
             ' Only this SqlException error code is reported through the foreign key constraint
             ' message. Every other exception gets the generic text. Steps already done are not
             ' undone here.
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Adjustment Reason' Record: " & ex.Message, ex)

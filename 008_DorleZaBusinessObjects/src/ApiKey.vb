@@ -452,6 +452,7 @@ Public Class ApiKey
             For I = 0 To unCheckedValues.Length - 1
                 Dim specificIdValue As Integer = CInt(unCheckedValues(I))
                 .ClearFilterParameters()
+                .Id = specificIdValue
                 'Remove record from database
                 If Not RecordExists(filterArgs) Then Continue For
                 Me.EnforceDelete = True
@@ -597,7 +598,7 @@ Public Class ApiKey
                 Dim _methResult = New Torvovia.Core.MethodResult
                 If MyBase.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, _methResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.iDelete, ID)
+                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.iDelete, value)
                     End If
                     _methResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
@@ -655,9 +656,9 @@ Public Class ApiKey
         Catch ex As Exception
             If TypeOf ex Is SqlClient.SqlException Then
                 Dim m_sql = CType(ex, SqlClient.SqlException)
-                ' A SqlException with this ErrorCode gets the foreign-key message. Every other
+                ' A SqlException with this Number gets the foreign-key message. Every other
                 ' exception gets the generic text with ex.Message.
-                If m_sql.ErrorCode = -2146232060 Then
+                If m_sql.Number = 547 Then
                     Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -699,6 +699,7 @@ Public Class BankAccountFormat
 					For i As Integer = 0 To unCheckedValues.Length - 1
 						lngValue = unCheckedValues(i)
 						.ClearFilterParameters()
+						.Id("=") = lngValue
 						REM 'Is this record in the database?
 						If RecordExists(filterargs) Then
 							REM 'Yes - Delete it
@@ -918,7 +919,7 @@ Public Class BankAccountFormat
 				errmsg = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, errmsg.ErrorMessage) Then
 					REM ' If in the data class all we need is a AcceptChanges if not done in the client side
-					If broadCastEvents Then Broadcast(zalbeRexAction.Delete, ID)
+					If broadCastEvents Then Broadcast(zalbeRexAction.Delete, value)
 					REM	--------------------------------------------
 					errmsg.Result = IMethodResult.MethodResultStatus.Complete
 					REM	--------------------------------------------
@@ -983,7 +984,7 @@ Public Class BankAccountFormat
 				Catch ex As Exception
 
 					REM 'Check for foreign key violation, and send back a instructive error message if found.
-					If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+					If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					Else
 						Return New MethodResult("Error Deleting 'Bank Account Format' Record: " & ex.Message, ex)

@@ -619,6 +619,7 @@ Public Class BatchCreationRule
                     For index As Integer = 0 To unCheckedValues.Length - 1
                         intId = CInt(unCheckedValues(index))
                         .ClearFilterParameters()
+                        .Id("=") = intId
                         If RecordExists(datRecordFilterArgs) Then
                             EnforceDelete = True  'Cascade associated children
                             datMethodResult = DeleteRecordsByFilterArguments(datRecordFilterArgs, False, True)
@@ -810,7 +811,7 @@ Public Class BatchCreationRule
                 Dim datResult As New MethodResult
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, datResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     datResult.Result = IMethodResult.MethodResultStatus.Success
 
                 Else
@@ -866,10 +867,10 @@ Public Class BatchCreationRule
                     End If
 
                 Catch ex As System.Exception
-                    ' SqlExceptions with this ErrorCode get the foreign-key message built by
+                    ' SqlExceptions with this Number get the foreign-key message built by
                     ' CoreApplication. Every other exception gets the generic text with its
                     ' own message.
-                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         datMethodResult = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 
                     Else

@@ -212,7 +212,8 @@ Public Class BatchMarket
         Me.EnforceDelete = True
         ' Existing links for the batch are removed first, so after success the batch is linked
         ' only to marketIds. The delete does not broadcast and ignores warnings.
-        Me.DeleteRecordsByBatchId(newBatchId, False, True)
+        Dim deleteResult As IMethodResult = Me.DeleteRecordsByBatchId(newBatchId, False, True)
+        If deleteResult.Result <> IMethodResult.MethodResultStatus.Successful Then Return deleteResult
 
         ' An empty marketIds leaves the batch with no links and still returns Successful. Every
         ' id, duplicates included, goes through its own AddNew and SaveRecord.
@@ -789,10 +790,14 @@ Public Class BatchMarket
                         Dim checkedId As Integer = CInt(checkedValues(i))
                         '--Using Filter Arguments to set Filter values and check if record is found 
                         .ClearFilterParameters()
+                        .BatchId("=") = iParentId
+                        .MarketId("=") = checkedId
                         If Me.RecordExists(filterArgs) Then
                             'Nothing to do
                         Else
                             Me.AddNew()
+                            Me.BatchId = iParentId
+                            Me.MarketId = checkedId
                             ' Rows are saved without a broadcast. The first failed save returns at
                             ' once, and earlier saves stay in place.
                             Dim mr As IMethodResult = Me.SaveRecord(False)
@@ -804,6 +809,8 @@ Public Class BatchMarket
                     For k As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CInt(unCheckedValues(k))
                         .ClearFilterParameters()
+                        .BatchId("=") = iParentId
+                        .MarketId("=") = unCheckedId
                         If Me.RecordExists(filterArgs) Then
                             ' EnforceDelete is set before each delete and is left set on this
                             ' instance afterwards.
@@ -1011,11 +1018,11 @@ Public Class BatchMarket
                 Dim mmr As New MethodResult
 
                 ' On the data-service path the delete is done remotely, with EnforceDelete passed
-                ' along. Broadcast uses this object's ID rather than the value argument.
+                ' along. Broadcast uses the value argument.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mmr.ErrorMessage) = True Then
                     If broadCastEvents Then
                         '-- Tell all other clients that this object has been changed/added so they can refresh (if applicable)
-                        Broadcast(IObjectEvents.zalbeRexAction.rObjectDeleted, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.rObjectDeleted, value)
                     End If
                     mmr.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -1060,9 +1067,9 @@ Public Class BatchMarket
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
                     If TypeOf ex Is SqlException Then
-                        ' Only this ErrorCode value is turned into the foreign-key constraint
+                        ' Only this Number value is turned into the foreign-key constraint
                         ' message. Every other exception falls through to the generic message.
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

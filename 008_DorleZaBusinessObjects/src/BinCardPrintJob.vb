@@ -627,7 +627,7 @@ Public Class BinCardPrintJob
                 End If
 
                 Try
-                    Dim dbCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
+                    Using dbCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
 
 
                     Dim returnedRows As Integer = ExecuteNonQuery(Me.mSysArgs, Me.mDbTransaction, dbCommand)
@@ -665,6 +665,7 @@ Public Class BinCardPrintJob
 
                     mbIsNew = False
                     ret.Result = IMethodResult.MethodResultStatus.Successful
+                    End Using
 
                 Catch ex As Exception
                     ' An exception leaves mbIsNew, OldId and the row's change state as they
@@ -720,6 +721,7 @@ Public Class BinCardPrintJob
                         Dim othersideId As Integer = CInt(unCheckedValues(i))
 
                         .ClearFilterParameters()
+                        .Id("=") = othersideId
 
                         If RecordExists(fArgs) Then
                             EnforceDelete = True
@@ -954,7 +956,7 @@ Public Class BinCardPrintJob
             Case ISystemArguments.ClientTypeIndex.Mobile, ISystemArguments.ClientTypeIndex.WebApi
                 Dim mResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     mResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     mResult.Result = IMethodResult.MethodResultStatus.Exception
@@ -966,13 +968,12 @@ Public Class BinCardPrintJob
 
                 Try
                     ret = OpenRecord(value)
+                    If ret.Result <> IMethodResult.MethodResultStatus.Successful Then Return ret
 
                     ' Check to see if this record has already been soft deleted...
                     If (Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction)) And Not Me.EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
-
-                    If ret.Result <> IMethodResult.MethodResultStatus.Successful Then Return ret
 
                     ' Check to see if it's ok to delete...
                     ret = Me.DeleteRecordOK(value, True)
@@ -1003,10 +1004,10 @@ Public Class BinCardPrintJob
                     ret = New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is reported through the foreign-key
+                    ' A SqlException with this Number is reported through the foreign-key
                     ' constraint message. Any other exception gets the general delete message.
                     If TypeOf ex Is SqlClient.SqlException Then
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

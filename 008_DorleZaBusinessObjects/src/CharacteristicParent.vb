@@ -582,6 +582,7 @@ Imports Torvovia.Interfaces
                         targetObjectId = unCheckedValues(cnt)
 
                         .ClearFilterParameters()
+                        .Id("=") = targetObjectId
 
                         ' if it is present then remove it
                         If RecordExists(filterArgs) Then
@@ -747,7 +748,7 @@ Imports Torvovia.Interfaces
 
         ' CHECK UNIQUES 
 
-        If RecordCount(filterArgs) > 0 Then
+        If Not SkipDbUniquesness AndAlso RecordCount(filterArgs) > 0 Then
             errors.Add(New ValidateRecordResult(FieldNames.CharacteristicParentDescription, "A record with this Description already exists.  Note: " & _
               "Check for any deleted record(s) which may conflict and reactivate if necessary."))
         End If
@@ -795,7 +796,7 @@ Imports Torvovia.Interfaces
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myMethodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     myMethodResult.Result = IMethodResult.MethodResultStatus.Pass
                 Else
@@ -856,10 +857,10 @@ Imports Torvovia.Interfaces
                     End If
 
                 Catch ex As Exception
-                    ' Only SqlExceptions with this ErrorCode get the foreign-key wording from
+                    ' Only SqlExceptions with this Number get the foreign-key wording from
                     ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the
                     ' generic message with ex.Message.
-                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

@@ -515,6 +515,7 @@ Public Class CharacteristicType
                     ' Delete the unchecked elements
                     For Each iId As Integer In unCheckedValues
                         .ClearFilterParameters()
+                        .Id("=") = iId
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -692,7 +693,7 @@ Public Class CharacteristicType
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
                         ' Broadcast the Deleted event
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -751,10 +752,10 @@ Public Class CharacteristicType
 
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
-            ' A SqlException with this ErrorCode is reported with the foreign-key constraint
+            ' A SqlException with this Number is reported with the foreign-key constraint
             ' message, keeping the exception attached. Any other failure gets the generic delete
             ' message.
-            If (TypeOf (ex) Is SqlClient.SqlException) AndAlso (CType(ex, SqlClient.SqlException).ErrorCode = -2146232060) Then
+            If (TypeOf (ex) Is SqlClient.SqlException) AndAlso (CType(ex, SqlClient.SqlException).Number = 547) Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             mResult = New MethodResult("Error Deleting 'Characteristic Type' Record: " & ex.Message, ex)

@@ -774,6 +774,7 @@ Public Class ChargeMethod
                     Next
                     For Each i As Integer In unCheckedValues
                         .ClearFilterParameters()
+                        .Id = i
                         If Me.RecordExists(oArgs) Then
                             'delete the record using ID.
                             Me.EnforceDelete = True
@@ -981,7 +982,7 @@ Public Class ChargeMethod
                     ' itself. DeleteRecordOK and DeleteChildren below are not run for these
                     ' clients.
                     If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, res.ErrorMessage) Then
-                        If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.objectDeleted, Me.ID)
+                        If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.objectDeleted, value)
                         res.Result = IMethodResult.MethodResultStatus.Success
                     Else
                         res.Result = IMethodResult.MethodResultStatus.ServerError
@@ -1040,7 +1041,7 @@ Public Class ChargeMethod
 
                     Catch ex As Exception
                         If TypeOf ex Is SqlException Then
-                            If DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                            If DirectCast(ex, SqlException).Number = 547 Then
                                 'Foreign Key Violation
                                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                             End If
@@ -1692,7 +1693,7 @@ Public Class ChargeMethod
             ' PerKGTipped gives Kgs and PerPallet gives Units.
             Case ChargeMethodIndex.PerKgPacked, ChargeMethodIndex.PerKgSold, ChargeMethodIndex.PerKgReceived, ChargeMethodIndex.PerKgFromPackrun, ChargeMethodIndex.PerKGTipped
                 Return UnitType.Kgs
-            Case ChargeMethodIndex.PerTCE, ChargeMethodIndex.PerTCETipped, ChargeMethodIndex.PerTCEPacked, ChargeMethodIndex.Despatchtce, ChargeMethodIndex.Creditedtce
+            Case ChargeMethodIndex.PerTCE, ChargeMethodIndex.PerTCETipped, ChargeMethodIndex.PerTCEPacked, ChargeMethodIndex.Despatchtce, ChargeMethodIndex.Creditedtce, ChargeMethodIndex.Debitedtce
                 Return UnitType.Tces
             Case Else
                 Return UnitType.Units

@@ -543,6 +543,7 @@ Public Class ChargeMethodToCharacteristicParent
                 Dim findResult As Torvovia.Interfaces.IMethodResult
                 ' CInt throws for a parentId that is not numeric, before any row is touched.
                 Dim theParentId As Integer = CInt(parentId)
+                Dim parentIsCharacteristicParent As Boolean = parentObjectTypeName = "CharacteristicParent"
                 Dim filterargs As ChargeMethodToCharacteristicParent.FilterArguments
                 filterargs = New ChargeMethodToCharacteristicParent.FilterArguments()
                 With filterargs
@@ -550,9 +551,13 @@ Public Class ChargeMethodToCharacteristicParent
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim checkedValue As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .ChargeMethodId = If(parentIsCharacteristicParent, checkedValue, theParentId)
+                        .CharacteristicParentId = If(parentIsCharacteristicParent, theParentId, checkedValue)
                         'WORM Table - check if same record exists
                         If Me.RecordExists(filterargs) = False Then
                             Me.AddNew()
+                            Me.ChargeMethodId = If(parentIsCharacteristicParent, checkedValue, theParentId)
+                            Me.CharacteristicParentId = If(parentIsCharacteristicParent, theParentId, checkedValue)
                             findResult = Me.SaveRecord(False)
                             ' Inserts run before deletes. The first failing save or delete ends
                             ' the pass and returns its result, and changes already made stay in
@@ -566,6 +571,8 @@ Public Class ChargeMethodToCharacteristicParent
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedValue As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .ChargeMethodId = If(parentIsCharacteristicParent, unCheckedValue, theParentId)
+                        .CharacteristicParentId = If(parentIsCharacteristicParent, theParentId, unCheckedValue)
                         If Me.RecordExists(filterargs) = True Then
                             Me.EnforceDelete = True
                             findResult = Me.DeleteRecordsByFilterArguments(filterargs, False, True)
@@ -695,7 +702,7 @@ Public Class ChargeMethodToCharacteristicParent
                 rResult = New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, rResult.ErrorMessage) = True Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     rResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK
                 Else
@@ -706,6 +713,7 @@ Public Class ChargeMethodToCharacteristicParent
                 Try
 
                     rResult = Me.OpenRecord(value)
+                    If rResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK Then Return rResult
                     ' A DeletedDate before the server date counts as already deleted. Unless
                     ' EnforceDelete is set, the call then returns OK without touching the
                     ' database, so deleting the same link twice does nothing more.
@@ -713,7 +721,6 @@ Public Class ChargeMethodToCharacteristicParent
                         'Record has already been deleted.
                         Return (New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK))
                     End If
-                    If rResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK Then Return rResult
                     rResult = Me.DeleteRecordOK(value, True)
                     If rResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK Then Return rResult
                     ' Children are deleted before the row itself. DeleteChildren has nothing to
@@ -739,12 +746,12 @@ Public Class ChargeMethodToCharacteristicParent
                     End If
                     Return (New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK))
                 Catch ex As Exception
-                    ' Only a SqlException with this ErrorCode gets the foreign-key message. Every
+                    ' Only a SqlException with this Number gets the foreign-key message. Every
                     ' other failure, SQL or not, gets the generic delete message. Both are
                     ' returned as results, not thrown.
                     If TypeOf (ex) Is SqlClient.SqlException Then
                         'Check for FOREIGN KEY constraint violation
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return (New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex))
                         End If
                     End If

@@ -524,6 +524,7 @@ Public Class CommsMethod
             Dim anId As Integer = CType(checkedValues(currentId), Integer)
 
             .ClearFilterParameters()
+            .Id = anId
             If Not RecordExists(filterArgs) Then
               Me.AddNew()
               result = Me.SaveRecord(False)
@@ -536,6 +537,7 @@ Public Class CommsMethod
           For currentId = 0 To unCheckedValues.Length - 1
             Dim anId As Integer = CType(unCheckedValues(currentId), Integer)
             .ClearFilterParameters()
+            .Id = anId
             If RecordExists(filterArgs) Then
               ' EnforceDelete is left True on this instance after the loop, so it affects later
               ' deletes.
@@ -712,7 +714,7 @@ Public Class CommsMethod
         ' The remote provider receives EnforceDelete, so a flag set on this instance carries over.
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, wcfResult.ErrorMessage) Then
           If broadCastEvents Then
-            Broadcast(IObjectEvents.zalbeRexAction.Removed, Me.ID)
+            Broadcast(IObjectEvents.zalbeRexAction.Removed, value)
           End If
           wcfResult.Result = IMethodResult.MethodResultStatus.Successful
         Else
@@ -728,12 +730,12 @@ Public Class CommsMethod
 
           ' A DeletedDate earlier than the server date counts as already deleted, so repeating a
           ' delete returns success without touching the row unless EnforceDelete is set.
-          If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
-            'record has already been deleted.
-            Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
-          ElseIf result.Result <> IMethodResult.MethodResultStatus.Successful Then
+          If result.Result <> IMethodResult.MethodResultStatus.Successful Then
             'record not found in the database.
             Return result
+          ElseIf Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            'record has already been deleted.
+            Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
           End If
 
           ' True is passed as ignoreWarnings whatever the caller asked for, so warnings never
@@ -766,7 +768,7 @@ Public Class CommsMethod
           Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
         Catch ex As Exception
-          If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+          If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           End If
 

@@ -514,6 +514,7 @@ Public Class ContainerType
                     For i As Integer = 0 To checkedValues.Length - 1
                         idList = CInt(checkedValues(i))
                         .ClearFilterParameters() ' Every filter
+                        .Id("=") = idList
                         If RecordExists(filterArgs) = False Then
                             AddNew()
                             saveResult = SaveRecord(False)
@@ -528,6 +529,7 @@ Public Class ContainerType
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         idList = CInt(unCheckedValues(i))
                         .ClearFilterParameters() ' Every filter
+                        .Id("=") = idList
 
                         If RecordExists(filterArgs) = True Then
                             Me.EnforceDelete = True
@@ -712,7 +714,7 @@ Public Class ContainerType
             Case ISystemArguments.ClientTypeIndex.Wcf, ISystemArguments.ClientTypeIndex.RestApi
                 deleteResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, deleteResult.ErrorMessage) = True Then
-                    If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.ObjectDelete, Me.ID) ' Send update message to all users on laptops and desktops.
+                    If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.ObjectDelete, value) ' Send update message to all users on laptops and desktops.
                     deleteResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     deleteResult.Result = IMethodResult.MethodResultStatus.FailureNoMessage
@@ -764,9 +766,9 @@ Public Class ContainerType
                     DeleteRecord = New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is reported through the foreign-key
+                    ' A SqlException with this Number is reported through the foreign-key
                     ' constraint message rather than the raw error text.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
 

@@ -479,6 +479,7 @@ Public Class CostAnalysisType
                     For index As Integer = 0 To checkedValues.Length - 1
                         Dim checkedValue As Integer = CInt(checkedValues(index))
                         .ClearFilterParameters()
+                        .Id("=") = checkedValue
                         If Not Me.RecordExists(filterArgs) Then
                             Me.AddNew()
                             Dim saveResult As IMethodResult = Me.SaveRecord(False)
@@ -491,6 +492,7 @@ Public Class CostAnalysisType
                     For index As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedValue As Integer = CInt(unCheckedValues(index))
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedValue
                         If Me.RecordExists(filterArgs) Then
                             ' EnforceDelete stays true on this object after the method
                             ' returns.
@@ -645,7 +647,7 @@ Public Class CostAnalysisType
             Case ISystemArguments.ClientTypeIndex.WebService, ISystemArguments.ClientTypeIndex.CachedWebService
                 Dim result As New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     result.Result = IMethodResult.MethodResultStatus.CommunicationError
@@ -658,7 +660,7 @@ Public Class CostAnalysisType
                     ' Compared with the server's date, not the client clock. A record whose
                     ' DeletedDate is already earlier counts as deleted: success is returned
                     ' with no write, audit or broadcast unless EnforceDelete is set.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+                    If ir.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
                     If ir.Result <> IMethodResult.MethodResultStatus.Successful Then
@@ -695,9 +697,9 @@ Public Class CostAnalysisType
                     End If
 
                 Catch ex As Exception
-                    ' SqlExceptions with this ErrorCode get the foreign-key message. All other
+                    ' SqlExceptions with this Number get the foreign-key message. All other
                     ' errors are wrapped with the record type name.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Cost Analysis Type' Record: " & ex.Message, ex)

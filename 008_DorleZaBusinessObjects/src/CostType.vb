@@ -843,6 +843,7 @@ Public Class CostType
                     For iLoop As Integer = 0 To checkedValues.Length - 1
                         checkedId = checkedValues(iLoop)
                         .ClearFilterParameters()
+                        .Id() = checkedId
 
                         If Not RecordExists(filterArgs) Then
                             AddNew()
@@ -857,6 +858,7 @@ Public Class CostType
                     For iLoop As Integer = 0 To unCheckedValues.Length - 1
                         uncheckedId = unCheckedValues(iLoop)
                         .ClearFilterParameters()
+                        .Id() = uncheckedId
 
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays set on this instance after the call.
@@ -1078,7 +1080,7 @@ Public Class CostType
                 Dim outcome As New MethodResult
                 Dim ok As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, outcome.ErrorMessage)
                 If ok Then
-                    If broadCastEvents Then Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.delete, ID)
+                    If broadCastEvents Then Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.delete, value)
                     outcome.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
                     outcome.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.ServiceFailure
@@ -1134,9 +1136,9 @@ Public Class CostType
 
                 Catch ex As Exception
 
-                    ' A SqlException with this ErrorCode gets the foreign-key constraint
+                    ' A SqlException with this Number gets the foreign-key constraint
                     ' message. Any other failure, SQL or not, falls to the generic text below.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
 
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         '                                               Perhaps later pick off the constraint names one by one to get a better error message from the ex.Message Inner Exception.

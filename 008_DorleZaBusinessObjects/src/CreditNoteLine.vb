@@ -588,8 +588,12 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                     For s = 0 To checkedValues.Length - 1
                         n = CInt(checkedValues(s))
                         .ClearFilterParameters()
+                        .CreditNoteId("=") = CInt(parentId)
+                        .OrderLineId("=") = n
                         If Not RecordExists(filterArgs) Then
                             Me.AddNew()
+                            Me.CreditNoteId = CInt(parentId)
+                            Me.OrderLineId = n
                             Dim mr As IMethodResult = Me.SaveRecord(False)
                             If mr.Result <> IMethodResult.MethodResultStatus.success Then Return mr
                         End If
@@ -598,6 +602,8 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                     For i = 0 To unCheckedValues.Length - 1
                         n = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .CreditNoteId("=") = CInt(parentId)
+                        .OrderLineId("=") = n
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             Dim mr As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -720,7 +726,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             Case ISystemArguments.ClientTypeIndex.DataExchange, ISystemArguments.ClientTypeIndex.FreshPlatformApi
                 Dim mr As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mr.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.Id)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     mr.Result = IMethodResult.MethodResultStatus.success
                 Else
                     mr.Result = IMethodResult.MethodResultStatus.DatabaseFailure
@@ -764,11 +770,11 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                     sprocesscosts.QueueCreditNotePalletLines({CreditNoteId})
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' Only an SqlException with this ErrorCode gets the foreign-key wording
+                    ' Only an SqlException with this Number gets the foreign-key wording
                     ' from CreateForeignKeyConstraintErrorMessage. Every other failure is
                     ' returned with the generic delete message.
                     If TypeOf ex Is SqlClient.SqlException Then
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If
@@ -1254,11 +1260,11 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         Dim errors As New List(Of IValidateRecordResult)
-        ' Only 0 is rejected here.
-        If Me.OrderLineId = 0 Then
+        ' Zero and negative ids, including the -1 default, are rejected here.
+        If Me.OrderLineId <= 0 Then
             errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Order Line must be specified."))
         End If
-        If Me.CreditNoteId = 0 Then
+        If Me.CreditNoteId <= 0 Then
             errors.Add(New ValidateRecordResult(FieldNames.CreditNoteId, "Credit Note must be specified."))
         End If
         ' Quantity is required only when order-line despatching is off. With it on, a zero

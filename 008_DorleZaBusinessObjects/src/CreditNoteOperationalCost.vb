@@ -681,8 +681,12 @@ Public Class CreditNoteOperationalCost
                 ' Ensure record exists
                 ' clear out the filterArgs
                 .ClearFilterParameters()
+                .CreditNoteId("=") = parentid1
+                .SundryCostTypeId("=") = avStrr
                 If Not RecordExists(filterArgs) Then
                     AddNew()
+                    CreditNoteId = parentid1
+                    SundryCostTypeId = avStrr
                     ' Save will return via the ValidateRecord() function abovem, ensures record doesn't already exist
                     Dim mrSave As Torvovia.Interfaces.IMethodResult = SaveRecord(False)
                     If mrSave.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Return mrSave
@@ -693,6 +697,8 @@ Public Class CreditNoteOperationalCost
             For j As Integer = 0 To i
                 Dim avStrr As Integer = unCheckedValues(j)
                 .ClearFilterParameters()
+                .CreditNoteId("=") = parentid1
+                .SundryCostTypeId("=") = avStrr
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim mrDel As Torvovia.Interfaces.IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -889,7 +895,7 @@ Public Class CreditNoteOperationalCost
             Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.ServiceClient, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.None
                 Dim mrd As New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mrd.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     mrd.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
                     mrd.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.ApplicationError
@@ -904,8 +910,8 @@ Public Class CreditNoteOperationalCost
             ' A DeletedDate earlier than the server date counts as already deleted. Unless
             ' EnforceDelete is set, the call then returns Success without touching the database,
             ' auditing or queueing a recalculation.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
             If mr.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Return mr
+            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
 
             ' True is passed, so warnings never stop the delete here whatever ignoreWarnings says;
             ' only an error message does.
@@ -935,10 +941,10 @@ Public Class CreditNoteOperationalCost
             If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
             mr = New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
-            ' SqlExceptions with this ErrorCode get the foreign-key message built by
+            ' SqlExceptions with this Number get the foreign-key message built by
             ' CreateForeignKeyConstraintErrorMessage. Every other failure returns the raw
             ' exception text.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             mr = New Torvovia.Core.MethodResult("Error Deleting 'Credit Note Operational Cost' Record: " & ex.Message, ex)

@@ -622,8 +622,12 @@ Public Class CreditPack
                     For i As Integer = 0 To checkedValues.Length - 1
                         val = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .PackId = val
+                        .CreditNoteLineId = pid
                         If Not Me.RecordExists(args) Then
                             Me.AddNew()
+                            Me.PackId = val
+                            Me.CreditNoteLineId = pid
                             Dim result As IMethodResult = Me.SaveRecord(False)
                             If result.Result <> IMethodResult.MethodResultStatus.Successful Then
                                 Return result
@@ -635,6 +639,8 @@ Public Class CreditPack
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         val = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .PackId = val
+                        .CreditNoteLineId = pid
                         If Me.RecordExists(args) Then
                             EnforceDelete = True
                             Dim result As IMethodResult = Me.DeleteRecordsByFilterArguments(args, False, True)
@@ -794,7 +800,7 @@ Public Class CreditPack
                 Dim response As New MethodResult()
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, response.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     response.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     response.Result = IMethodResult.MethodResultStatus.InternalError
@@ -849,11 +855,11 @@ Public Class CreditPack
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
                 Catch E As Exception
-                    ' A SqlException with this ErrorCode gets its message rebuilt by
+                    ' A SqlException with this Number gets its message rebuilt by
                     ' CreateForeignKeyConstraintErrorMessage. Every other failure gets the generic
                     ' text with the raw message.
                     If TypeOf E Is SqlClient.SqlException Then
-                        If CType(E, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(E, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(E.Message), E)
                         End If
                     End If

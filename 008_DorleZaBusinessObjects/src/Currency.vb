@@ -874,6 +874,8 @@ Public Class Currency
                         '
                         .ClearFilterParameters()
 
+                        .Id = valueId
+
                         If RecordExists(FilterArgs) Then
 
                             EnforceDelete = True
@@ -1097,7 +1099,7 @@ Public Class Currency
 
 
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.ecoDelete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.ecoDelete, value)
                     End If
 
                     result.Result = MethodResultStatus.Success
@@ -1173,7 +1175,7 @@ Public Class Currency
 
                     ' Handle Referential integrity error!
                     '
-                    If TypeOf myException Is SqlException AndAlso CType(myException, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf myException Is SqlException AndAlso CType(myException, SqlException).Number = 547 Then
 
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(myException.Message), myException)
 

@@ -521,6 +521,7 @@ Public Class CustomFileFormatExportSource
 			For i As Integer = 0 To unCheckedValues.Length - 1
 				unCheckedValue = CInt(unCheckedValues(i))
 				.ClearFilterParameters()
+				.Id("=") = unCheckedValue
 				If RecordExists(datCustomFileFormatExportSource) Then
 					Me.EnforceDelete = True
 					Dim rslt As IMethodResult = DeleteRecordsByFilterArguments(datCustomFileFormatExportSource, False, True)
@@ -705,7 +706,7 @@ Public Class CustomFileFormatExportSource
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rslt.ErrorMessage) Then
 
 					If broadCastEvents Then
-						Broadcast(IObjectEvents.zalbeRexAction.saDeleted, ID)
+						Broadcast(IObjectEvents.zalbeRexAction.saDeleted, value)
 					End If
 					rslt.Result = IMethodResult.MethodResultStatus.cvSuccess
 
@@ -764,7 +765,7 @@ Public Class CustomFileFormatExportSource
 			If TypeOf ex Is SqlClient.SqlException Then
 				' Only this error code is reported with the foreign key constraint message.
 				' Every other failure gets the generic delete message.
-				If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+				If CType(ex, SqlClient.SqlException).Number = 547 Then
 					Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 				End If
 			End If

@@ -1186,6 +1186,8 @@ Public Class [CustomFileFormatMapping]
 			For index As Integer = 0 To unCheckedValues.Length - 1
 				Dim unCheckedId As Integer = CInt(unCheckedValues(index))
 				.ClearFilterParameters()
+				.CustomFileFormatId = parentIdValue
+				.CustomFileFormatMappingExportFieldId = unCheckedId
 				If RecordExists(filterArguments) Then
 					EnforceDelete = True
 					Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArguments, False, True)
@@ -1358,7 +1360,7 @@ Public Class [CustomFileFormatMapping]
 				methodResult = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
 					If broadCastEvents Then
-						Broadcast(IObjectEvents.zalbeRexAction.DELETE, Me.ID)
+						Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
 					End If
 					methodResult.Result = IMethodResult.MethodResultStatus.Success
 				Else

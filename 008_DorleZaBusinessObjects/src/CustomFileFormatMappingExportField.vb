@@ -815,6 +815,7 @@ Public Class CustomFileFormatMappingExportField
             For loop1 As Integer = 0 To (unCheckedValues.Length - 1)
                 Dim intValue As Integer = unCheckedValues(loop1)
                 .ClearFilterParameters()
+                .Id("=") = intValue
 
                 If Me.RecordExists(args) Then
                     ' Need to enforce this delete to its locked
@@ -1093,7 +1094,7 @@ Public Class CustomFileFormatMappingExportField
                 With methodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, .ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         End If
                         .Result = IMethodResult.MethodResultStatus.Success
                     Else
@@ -1142,15 +1143,15 @@ Public Class CustomFileFormatMappingExportField
                 DeleteRecordAudit()
 
                 If broadCastEvents Then
-                    ' The local path broadcasts the ID that was passed in, while the remote
-                    ' path broadcasts Me.ID.
+                    ' The local path broadcasts the ID that was passed in, as does the remote
+                    ' path.
                     Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                 End If
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End With
         Catch ex As Exception
             ' Check if match on Foreign Key Constraint
-            If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

@@ -393,6 +393,7 @@ Public Class CustomFileFormatMappingFormatType
                     For Each value As Object In checkedValues
                         Dim id As Integer = value
                         .ClearFilterParameters()
+                        .Id("=") = id
                         If Not RecordExists(filterArgs) Then
                             AddNew()
                             'Save Child Record Changes
@@ -405,6 +406,7 @@ Public Class CustomFileFormatMappingFormatType
                     For Each value As Object In unCheckedValues
                         Dim id As Integer = value
                         .ClearFilterParameters()
+                        .Id("=") = id
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim result As Torvovia.Interfaces.IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -539,7 +541,7 @@ Public Class CustomFileFormatMappingFormatType
                 Dim methodResult As New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, methodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                        Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK
                 Else
@@ -593,7 +595,7 @@ Public Class CustomFileFormatMappingFormatType
             Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK)
         Catch ex As Exception
             If TypeOf ex Is SqlClient.SqlException Then
-                If DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                     Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

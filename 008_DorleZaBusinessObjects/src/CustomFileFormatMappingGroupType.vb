@@ -436,6 +436,7 @@ Public Class CustomFileFormatMappingGroupType
                     For i = 0 To unCheckedValues.Length - 1
                         itemId = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = itemId
                         If RecordExists(f) Then
                             EnforceDelete = True 'permanently deletes the existing record, so it can be re-added.
                             result = DeleteRecordsByFilterArguments(f, False, True)
@@ -587,7 +588,7 @@ Public Class CustomFileFormatMappingGroupType
                 ' permanent delete is chosen the same way on both paths.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, errr.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     errr.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -644,7 +645,7 @@ Public Class CustomFileFormatMappingGroupType
                     ' A SqlException carrying this error code is reported through the
                     ' foreign-key constraint message builder; any other exception gets a
                     ' generic message with the exception attached.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Custom File Format Mapping Group Type' Record: " & ex.Message, ex)

@@ -461,6 +461,7 @@ Public Class CustomFileFormatMappingSortType : Inherits BaseBusinessClass
                     Dim itemId = CInt(unCheckedValues(i))
                     With filterArguments
                         .ClearFilterParameters()
+                        .Id = itemId
 
                     End With
 
@@ -614,7 +615,7 @@ Public Class CustomFileFormatMappingSortType : Inherits BaseBusinessClass
                 If Not mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, m.ErrorMessage) Then
                     m.Result = IMethodResult.MethodResultStatus.[Error]
                 Else
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                     m.Result = IMethodResult.MethodResultStatus.Success
                 End If
                 Return m
@@ -665,10 +666,10 @@ Public Class CustomFileFormatMappingSortType : Inherits BaseBusinessClass
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' Only SqlExceptions with this ErrorCode get the
+                    ' Only SqlExceptions with this Number get the
                     ' CreateForeignKeyConstraintErrorMessage text. Everything else gets the
                     ' generic message with ex.Message appended.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Custom File Format Mapping Sort Type' Record: " & ex.Message, ex)

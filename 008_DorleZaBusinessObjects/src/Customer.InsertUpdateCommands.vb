@@ -323,12 +323,12 @@ Partial Public Class Customer
 
 
         ' Mobile clients do not use the SQL path below; the data provider performs the delete and
-        ' fills oResult.ErrorMessage. The broadcast here sends ID rather than value.
+        ' fills oResult.ErrorMessage. The broadcast here sends value.
         If mSysArgs.ClientType = Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.DotNetMobile OrElse mSysArgs.ClientType = Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.UWPMobile Then
             Dim oResult As IMethodResult = New MethodResult()
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, oResult.ErrorMessage) Then
                 If broadCastEvents Then
-                    Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.eDelete, ID)
+                    Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.eDelete, value)
                 End If
                 oResult.Result = IMethodResult.MethodResultStatus.Successful
             Else
@@ -341,11 +341,11 @@ Partial Public Class Customer
         Try
 
             Dim oResult as IMethodResult = OpenRecord (value)
+            If oResult.result <> IMethodResult.MethodResultStatus.Successful Then Return oResult 
             ' The comparison uses the server date read through the current transaction, so the
             ' client clock plays no part. A record already soft-deleted is reported as successful
             ' unless EnforceDelete is set.
             If DeletedDate < mSysArgs.GetServerDate (mDbTransaction) And EnforceDelete = False Then Return New MethodResult (Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful) 'If the record has previously been deleted then do nothing and return successful.
-            If oResult.result <> IMethodResult.MethodResultStatus.Successful Then Return oResult 
             ' Delete checks run before any children are removed, so a refusal leaves the data
             ' unchanged.
             oResult = DeleteRecordOK (value, True)
@@ -374,9 +374,9 @@ Partial Public Class Customer
 
 
         Catch ex as SqlException
-            ' A SqlException with this ErrorCode is reported through the foreign-key constraint
+            ' A SqlException with this error number is reported through the foreign-key constraint
             ' message. Any other SqlException gets the generic text.
-            If ex.ErrorCode = -2146232060 Then
+            If ex.Number = 547 Then
                 Return New MethodResult (CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 
             End If

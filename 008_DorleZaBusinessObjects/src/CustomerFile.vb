@@ -615,6 +615,7 @@ Public Class CustomerFile
             For i As Integer = 0 To unCheckedValues.Length - 1
                 iUnCheckedValue = CType(unCheckedValues(i), Integer)
                 .ClearFilterParameters()
+                .Id = iUnCheckedValue
                 If RecordExists(objCheckedListfilter) Then
                     Me.EnforceDelete = True
                     Dim result = DeleteRecordsByFilterArguments(objCheckedListfilter, False, True)
@@ -823,7 +824,7 @@ Public Class CustomerFile
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings,
                                                          Me.EnforceDelete, objMethodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     objMethodResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -869,7 +870,7 @@ Public Class CustomerFile
 
         Catch ex As Exception
             If TypeOf ex Is SqlException Then
-                If CType(ex, SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -505,9 +505,13 @@ Public Class CustomerMobileProduct
                     For i = 0 To checkedValues.Length - 1
                         Dim intIdx As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .CustomerId("=") = intId
+                        .ProductId("=") = intIdx
 
                         If Not RecordExists(objFilterArgs) Then
                             AddNew()
+                            Me.CustomerId = intId
+                            Me.ProductId = intIdx
                             Dim r As IMethodResult = SaveRecord(False)
                             If r.Result <> MethodResultStatus.Success Then
                                 Return r
@@ -518,6 +522,8 @@ Public Class CustomerMobileProduct
                     For i = 0 To unCheckedValues.Length - 1
                         Dim intIdx As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .CustomerId("=") = intId
+                        .ProductId("=") = intIdx
 
                         If RecordExists(objFilterArgs) Then
                             EnforceDelete = True
@@ -632,11 +638,11 @@ Public Class CustomerMobileProduct
 
         Dim colValidationResults As New List(Of IValidateRecordResult)
 
-        If CustomerId = 0 Then
+        If CustomerId <= 0 Then
             colValidationResults.Add(New ValidateRecordResult(FieldNames.CustomerId, "Customer must be specified."))
         End If
 
-        If ProductId = 0 Then
+        If ProductId <= 0 Then
             colValidationResults.Add(New ValidateRecordResult(FieldNames.ProductId, "Product must be specified."))
         End If
 
@@ -696,7 +702,7 @@ Public Class CustomerMobileProduct
                 Dim r1 As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, r1.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, [ID])
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     r1.Result = MethodResultStatus.Success
                 Else
@@ -712,10 +718,10 @@ Public Class CustomerMobileProduct
                     ' A record whose DeletedDate is already before the server date counts as
                     ' deleted, so Success is returned without deleting again unless EnforceDelete
                     ' is set. And evaluates both sides, so the server date is always fetched.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
-                        Return New MethodResult(MethodResultStatus.Success)
-                    ElseIf (result.Result <> MethodResultStatus.Success) Then
+                    If (result.Result <> MethodResultStatus.Success) Then
                         Return result
+                    ElseIf DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                        Return New MethodResult(MethodResultStatus.Success)
                     End If
 
 
@@ -752,7 +758,7 @@ Public Class CustomerMobileProduct
 
                     Return New MethodResult(MethodResultStatus.Success)
 
-                Catch ex As SqlClient.SqlException When ex.ErrorCode = -2146232060
+                Catch ex As SqlClient.SqlException When ex.Number = 547
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 Catch e As Exception
                     Return New MethodResult("Error Deleting 'Customer Mobile Product' Record: " & e.Message, e)

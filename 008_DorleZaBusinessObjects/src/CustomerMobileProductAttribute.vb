@@ -1006,9 +1006,12 @@ Public Class CustomerMobileProductAttribute
             Dim iValue As Integer = CInt(checkedValues(i))
 
             .ClearFilterParameters()
+            .CustomerId("=") = iParentId
+            .Id("=") = iValue
 
             If Not RecordExists(filterArgs) Then
               AddNew()
+              CustomerId = iParentId
               result = SaveRecord(False)
               If result.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK Then Return result
             End If
@@ -1017,6 +1020,8 @@ Public Class CustomerMobileProductAttribute
           For i As Integer = 0 To unCheckedValues.Length - 1
             Dim iValue As Integer = CInt(unCheckedValues(i))
             .ClearFilterParameters()
+            .CustomerId("=") = iParentId
+            .Id("=") = iValue
 
             If RecordExists(filterArgs) Then
 
@@ -1262,7 +1267,7 @@ Public Class CustomerMobileProductAttribute
         Dim methodResult As Torvovia.Interfaces.IMethodResult = New Torvovia.Core.MethodResult()
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
 
-          If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, ID) 'Should this be before the success (somehow)?
+          If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value) 'Should this be before the success (somehow)?
           methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK
         Else
           methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Error
@@ -1315,10 +1320,10 @@ Public Class CustomerMobileProductAttribute
           result = New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK)
 
         Catch ex As Exception
-          ' A SqlException with this ErrorCode is turned into the foreign-key message built by
+          ' A SqlException with this Number is turned into the foreign-key message built by
           ' CoreApplication. All other exceptions are wrapped with ClassNameToText.
           If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).
-              ErrorCode = -2146232060 Then
+              Number = 547 Then
             Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           Else
             result = New Torvovia.Core.MethodResult(

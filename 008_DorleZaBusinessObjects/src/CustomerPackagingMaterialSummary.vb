@@ -642,6 +642,8 @@ Public Class CustomerPackagingMaterialSummary
                     For i = 0 To checkedValues.Length - 1
                         Dim thisValue As Integer = CType(checkedValues(i), Integer)
                         .ClearFilterParameters()
+                        .CustomerId("=") = thisParentId
+                        .PackagingMaterialId("=") = thisValue
                         If RecordExists(filterArgs) Then
                             ' Record already exists.
 
@@ -649,6 +651,8 @@ Public Class CustomerPackagingMaterialSummary
 
                             ' Save Checked Entry  - Insert it.
                             AddNew()
+                            Me.CustomerId = thisParentId
+                            Me.PackagingMaterialId = thisValue
                             ' As this is being done from another class and no broadcast is required of all the changes
                             ' (ie as all the changes will be broad cast by the control) pass the broadCastEvents = false
                             Dim result As IMethodResult = SaveRecord(False)
@@ -664,6 +668,8 @@ Public Class CustomerPackagingMaterialSummary
 
                         Dim thisValue As Integer = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .CustomerId("=") = thisParentId
+                        .PackagingMaterialId("=") = thisValue
 
                         If RecordExists(filterArgs) Then
                             ' Delete Unchecked Entry
@@ -860,7 +866,7 @@ Public Class CustomerPackagingMaterialSummary
             Case ISystemArguments.ClientTypeIndex.AppServerSide, ISystemArguments.ClientTypeIndex.WebServerSide
                 result = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     result.Result = IMethodResult.MethodResultStatus.Failure
@@ -918,10 +924,10 @@ Public Class CustomerPackagingMaterialSummary
 
 
                 Catch ex As Exception
-                    ' A SqlException whose ErrorCode equals this value gets its message reworded
+                    ' A SqlException whose Number equals this value gets its message reworded
                     ' by CreateForeignKeyConstraintErrorMessage. Every other exception is returned
                     ' with its raw message, so no exception leaves this method.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = &H80131904 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult(String.Concat("Error Deleting 'Customer Packaging Material Summary' Record: ", ex.Message), ex)

@@ -1324,7 +1324,7 @@ Public Class CustomerPlanLine
                 ' the outcome alone. Only the broadcast happens locally.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete,
                         remoteResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     remoteResult.Result = IMethodResult.MethodResultStatus.OK
                 Else
                     remoteResult.Result = IMethodResult.MethodResultStatus.DatabaseError
@@ -1383,11 +1383,11 @@ Public Class CustomerPlanLine
                         End With
                     End If
                 Catch ex As Exception
-                    ' Only SqlExceptions with this ErrorCode get the message built by
+                    ' Only SqlExceptions with this Number get the message built by
                     ' CoreApplication.CreateForeignKeyConstraintErrorMessage. Every other
                     ' exception gets the generic text below, with the exception attached.
                     If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso
-                       DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                       DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(
                             CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If

@@ -507,6 +507,7 @@ Public Class CustomerPlanLineIso
                     For ix = 0 To unCheckedValues.Length - 1
                         ct = CType(unCheckedValues(ix), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = ct
                         If Me.RecordExists(ft) Then
                             '* Delete Record
                             EnforceDelete = True
@@ -682,7 +683,7 @@ Public Class CustomerPlanLineIso
                 Dim mr As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     mr.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -696,14 +697,14 @@ Public Class CustomerPlanLineIso
                 Dim mr As IMethodResult
                 Try
                     mr = Me.OpenRecord(value)
+                    If mr.Result <> IMethodResult.MethodResultStatus.Success Then
+                        Return mr
+                    End If
                     ' A record whose DeletedDate is earlier than the server date is treated as
                     ' already deleted and reported as Success, unless EnforceDelete is set.
                     ' The server clock is read through the current transaction.
                     If Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
-                    End If
-                    If mr.Result <> IMethodResult.MethodResultStatus.Success Then
-                        Return mr
                     End If
 
                     '* Check if delete ok
@@ -743,7 +744,7 @@ Public Class CustomerPlanLineIso
 
                 Catch ex As Exception
                     If TypeOf (ex) Is System.Data.SqlClient.SqlException Then
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -281,7 +281,7 @@ Public Class CustomerPricingPeriod
             ' Each access runs a new query and nothing is cached, so keep the result in a local
             ' when iterating.
             Dim productPricing As New CustomerProductPricing(mSysArgs, mDbTransaction)
-            Return productPricing.ListAsCustomerProductPricingsByCustomerPricingPeriodId(ID, CreatedDateTime)
+            Return productPricing.ListAsCustomerProductPricingsByCustomerPricingPeriodId(ID, Date.Now)
         End Get
     End Property
 
@@ -466,6 +466,7 @@ Public Class CustomerPricingPeriod
             For iLp As Integer = 0 To unCheckedValues.Length - 1
                 Dim unCheckedValue As Integer = CInt(unCheckedValues(iLp))
                 .ClearFilterParameters()
+                .Id("=") = unCheckedValue
 
                 If Me.RecordExists(filterArgs) Then
                     Me.EnforceDelete = True
@@ -630,7 +631,7 @@ Public Class CustomerPricingPeriod
                 If Not mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, clientMethodResult.ErrorMessage) Then
                     clientMethodResult.Result = IMethodResult.MethodResultStatus.DbError
                 Else
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, value)
                     clientMethodResult.Result = IMethodResult.MethodResultStatus.OK
                 End If
                 Return clientMethodResult
@@ -666,10 +667,10 @@ Public Class CustomerPricingPeriod
             Return New MethodResult(IMethodResult.MethodResultStatus.OK)
         Catch ex As Exception
             If TypeOf ex Is SqlClient.SqlException Then
-                ' A SqlException with this ErrorCode is reported through
+                ' A SqlException with this Number is reported through
                 ' CreateForeignKeyConstraintErrorMessage. Any other exception returns its own
                 ' message.
-                If DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
+                If DirectCast(ex, SqlClient.SqlException).Number = 547 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Customer Pricing Period' Record: " & ex.Message, ex)
         End Try

@@ -466,6 +466,7 @@ Public Class DateType
                     For i = 0 To unCheckedValues.Length - 1
                         val = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = val
                         If RecordExists(filterArgs) = True Then
                             ' EnforceDelete stays True on this object after the loop.
                             EnforceDelete = True
@@ -646,7 +647,7 @@ Public Class DateType
                 Dim result1 As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result1.ErrorMessage) = True Then
                     If broadCastEvents = True Then
-                        Broadcast(IObjectEvents.zalbeRexAction.DeleteAction, ID())
+                        Broadcast(IObjectEvents.zalbeRexAction.DeleteAction, value)
                     End If
                     result1.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -696,9 +697,9 @@ Public Class DateType
 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
-                    ' Exceptions with this SqlException ErrorCode get the foreign-key message; all
+                    ' Exceptions with this SqlException Number get the foreign-key message; all
                     ' other failures are reported with their raw message.
-                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Date Type' Record: " & ex.Message, ex)

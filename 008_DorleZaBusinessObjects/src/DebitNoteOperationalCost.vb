@@ -820,8 +820,12 @@ Public Class DebitNoteOperationalCost
                     For i = 0 To checkedValues.Length - 1
                         out_debitNoteOperationalCostId = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .DebitNoteId = intParentId
+                        .SundryCostTypeId = out_debitNoteOperationalCostId
                         If Not RecordExists(filterArgs) Then
                             AddNew()
+                            DebitNoteId = intParentId
+                            SundryCostTypeId = out_debitNoteOperationalCostId
                             Dim createResult As IMethodResult = SaveRecord(False)
                             If createResult.Result <> IMethodResult.MethodResultStatus.Success Then
                                 Return createResult
@@ -834,6 +838,8 @@ Public Class DebitNoteOperationalCost
                     For i = 0 To unCheckedValues.Length - 1
                         out_debitNoteOperationalCostId = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .DebitNoteId = intParentId
+                        .SundryCostTypeId = out_debitNoteOperationalCostId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays True on this instance after the loop. Later
                             ' DeleteRecord and GetDeleteFilterArguments calls on it therefore
@@ -1066,7 +1072,7 @@ Public Class DebitNoteOperationalCost
             Case ISystemArguments.ClientTypeIndex.WinClientConnectedToWebServiceDirect, ISystemArguments.ClientTypeIndex.WinClientConnectedToWebServiceViaProxy
                 Dim deleteResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(DirectCast(Me, IDataObject), value, ignoreWarnings, EnforceDelete, deleteResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     deleteResult.Result() = IMethodResult.MethodResultStatus.Success
                 Else
                     deleteResult.Result = IMethodResult.MethodResultStatus.SystemError
@@ -1107,7 +1113,7 @@ Public Class DebitNoteOperationalCost
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         'RS_FIX_CRT_SOLUTION

@@ -490,6 +490,7 @@ Public Class DebitType
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim myItemId As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .Id() = myItemId
                         If Not RecordExists(myFilterArgs) Then
                             AddNew()
                             Dim myResult As IMethodResult = SaveRecord(False)
@@ -501,6 +502,7 @@ Public Class DebitType
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim myItemId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id() = myItemId
                         If RecordExists(myFilterArgs) Then
                             EnforceDelete = True 'we are saving a checklist and hence need to Enforce Delete
                             Dim myResult As IMethodResult = DeleteRecordsByFilterArguments(myFilterArgs, False, True)
@@ -680,7 +682,7 @@ Public Class DebitType
             Case ISystemArguments.ClientTypeIndex.WinForm, ISystemArguments.ClientTypeIndex.WebForm
                 Dim myResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID) 'Broadcast Event
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value) 'Broadcast Event
                     myResult.Result = MethodResultStatus.Successful
                 Else
                     myResult.Result = MethodResultStatus.Fail
@@ -730,10 +732,10 @@ Public Class DebitType
                     Return New MethodResult(MethodResultStatus.Successful)
 
                 Catch ex As Exception
-                    ' Only a SqlException with this ErrorCode goes through the foreign-key
+                    ' Only a SqlException with this error number goes through the foreign-key
                     ' constraint message. Every other failure, including other SQL errors, gets
                     ' the generic message with the exception text.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Debit Type' Record: " & ex.Message, ex)

@@ -653,9 +653,13 @@ Public Class DespatchAllocatePack
                    For recCnt = 0 To checkedValues.Length - 1
                        Dim itemId As Integer = checkedValues(recCnt)
                        .ClearFilterParameters()
+                       .DespatchId("=") = iParentID
+                       .PackId("=") = itemId
                        If Not RecordExists(filterArgs) Then
                            'If the orderline does not exist then create it
                            AddNew()
+                           Me.DespatchId = iParentID
+                           Me.PackId = itemId
 
                            ' Detail rows are saved without a broadcast.
                            opResult = SaveRecord(False) 'No need to broadcast an event for detail record
@@ -672,6 +676,8 @@ Public Class DespatchAllocatePack
                    For recCnt = 0 To unCheckedValues.Length - 1
                        Dim itemId As Integer = unCheckedValues(recCnt)
                        .ClearFilterParameters()
+                       .DespatchId("=") = iParentID
+                       .PackId("=") = itemId
                        If RecordExists(filterArgs) Then
                            'If the orderline exists then delete it
                            EnforceDelete = True
@@ -861,7 +867,7 @@ Public Class DespatchAllocatePack
     Dim opResult = New MethodResult
     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, opResult.ErrorMessage) Then
      'All good
-     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
      opResult.Result = IMethodResult.MethodResultStatus.Successful
     Else
      opResult.Result = IMethodResult.MethodResultStatus.Unsuccessful
@@ -914,7 +920,7 @@ Public Class DespatchAllocatePack
     Catch ex As Exception
            ' A SqlException with this error code gets the shared foreign-key message. Any other
            ' exception keeps its own message in the result, and nothing escapes as an exception.
-           If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+           If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                'Foreign key constraint violated
                Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
            Else

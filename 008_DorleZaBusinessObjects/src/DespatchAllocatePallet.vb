@@ -504,9 +504,13 @@ Required(ErrorMessage:="Pallet is required"), _
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim value As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .DespatchId = myParentId
+                        .PalletId = value
                         ' Each checked value is tested with a freshly cleared filter set.
                         If Not RecordExists(CType(myTempArgs, IFilterArguments)) Then
                             AddNew()
+                            Me.DespatchId = myParentId
+                            Me.PalletId = value
                             Dim myResult As IMethodResult = SaveRecord(False)
                             If myResult.Result <> IMethodResult.MethodResultStatus.OK Then Return myResult
                         End If
@@ -514,6 +518,8 @@ Required(ErrorMessage:="Pallet is required"), _
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim value As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .DespatchId = myParentId
+                        .PalletId = value
                         If RecordExists(CType(myTempArgs, IFilterArguments)) Then
                             ' force delete
                             EnforceDelete = True
@@ -668,7 +674,7 @@ Required(ErrorMessage:="Pallet is required"), _
             Case ISystemArguments.ClientTypeIndex.APPSERVER, ISystemArguments.ClientTypeIndex.CASSINI
                 Dim myRemoteResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, MyBase.EnforceDelete, myRemoteResult.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     myRemoteResult.Result = IMethodResult.MethodResultStatus.OK
                 Else
                     myRemoteResult.Result = IMethodResult.MethodResultStatus.RemoteFailed
@@ -718,10 +724,10 @@ Required(ErrorMessage:="Pallet is required"), _
                     Return New MethodResult(IMethodResult.MethodResultStatus.OK)
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is reworded through
+                    ' A SqlException with this Number is reworded through
                     ' CreateForeignKeyConstraintErrorMessage. Any other failure gets the generic
                     ' message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

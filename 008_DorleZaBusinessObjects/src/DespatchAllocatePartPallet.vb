@@ -787,6 +787,8 @@ Public Class DespatchAllocatePartPallet
                     For index = 0 To unCheckedValues.Length - 1
                         Dim childId As Integer = unCheckedValues(index)
                         .ClearFilterParameters()
+                        .DespatchId("=") = intParentId
+                        .PalletId("=") = childId
                         If Me.RecordExists(FA) Then         'There is an matching entry - delete it.
                             Me.EnforceDelete = True         'Force the deletion.
                             Dim oResult As IMethodResult = Me.DeleteRecordsByFilterArguments(FA, False, True)
@@ -932,19 +934,19 @@ Public Class DespatchAllocatePartPallet
 
         Dim errors As New List(Of IValidateRecordResult)
 
-        If DespatchId() = 0 Then
+        If DespatchId() <= 0 Then
             errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Despatch must be specified."))
         End If
 
-        If PalletId() = 0 Then
+        If PalletId() <= 0 Then
             errors.Add(New ValidateRecordResult(FieldNames.PalletId, "Pallet must be specified."))
         End If
 
-        If ProductId() = 0 Then
+        If ProductId() <= 0 Then
             errors.Add(New ValidateRecordResult(FieldNames.ProductId, "Product must be specified."))
         End If
 
-        If SupplierId() = 0 Then
+        If SupplierId() <= 0 Then
             errors.Add(New ValidateRecordResult(FieldNames.SupplierId, "Supplier must be specified."))
         End If
 
@@ -1007,7 +1009,7 @@ Public Class DespatchAllocatePartPallet
                 Dim result As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -1067,10 +1069,10 @@ Public Class DespatchAllocatePartPallet
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' Only a SqlException carrying this ErrorCode is reported through the
+                    ' Only a SqlException carrying this Number is reported through the
                     ' foreign-key constraint message. Every other failure gets the generic delete
                     ' message with its own text.
-                    If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Despatch Allocate Part Pallet' Record: " & ex.Message, ex)

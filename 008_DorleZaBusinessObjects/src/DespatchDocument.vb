@@ -597,6 +597,7 @@ Public Class [DespatchDocument]
      For i As Integer = 0 To checkedValues.Length - 1
       Dim id As Integer = CInt(checkedValues.GetValue(i))
       .ClearFilterParameters()
+      .Id() = id
       If Not RecordExists(CType(filterArgs, IFilterArguments)) Then
        AddNew()
        Dim result As IMethodResult = SaveRecord(False)
@@ -609,6 +610,7 @@ Public Class [DespatchDocument]
      For i As Integer = 0 To unCheckedValues.Length - 1
       Dim id As Integer = CInt(unCheckedValues.GetValue(i))
       .ClearFilterParameters()
+      .Id() = id
       If RecordExists(CType(filterArgs, IFilterArguments)) Then
        EnforceDelete = True
        Dim unCheckResult As IMethodResult = DeleteRecordsByFilterArguments(CType(filterArgs, IFilterArguments), False, True)
@@ -789,7 +791,7 @@ Public Class [DespatchDocument]
     If bSuccess Then
      ' Broadcast event
      If broadCastEvents Then
-      Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+      Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
      End If
      Result.Result = IMethodResult.MethodResultStatus.Succeeded
     Else
@@ -801,13 +803,13 @@ Public Class [DespatchDocument]
     Try
      Result = CType(OpenRecord(value), IMethodResult)
 
+     If Result.Result <> IMethodResult.MethodResultStatus.Succeeded Then
+      Return Result
+     End If
+
      ' Already been deleted
      If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
       Return New MethodResult(IMethodResult.MethodResultStatus.Succeeded)
-     End If
-
-     If Result.Result <> IMethodResult.MethodResultStatus.Succeeded Then
-      Return Result
      End If
 
      ' If record delete cannot be performed then quit
@@ -845,9 +847,9 @@ Public Class [DespatchDocument]
      Return New MethodResult(IMethodResult.MethodResultStatus.Succeeded)
 
     Catch ex As Exception
-     ' A SqlException with this ErrorCode is reported through the foreign key constraint message.
+     ' A SqlException with this Number is reported through the foreign key constraint message.
      ' Any other exception gets the generic message with ex.Message appended.
-     If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+     If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
       Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
      Else
       Return New MethodResult("Error Deleting 'Despatch Document' Record: " & ex.Message, ex)

@@ -1004,12 +1004,12 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         Dim mr As IMethodResult
         Select Case mSysArgs.ClientType
             ' Remote clients delete through DalvaVanProvider and pass EnforceDelete and
-            ' ignoreWarnings along. Their broadcast uses Me.ID.
+            ' ignoreWarnings along. Their broadcast uses value.
             Case ISystemArguments.ClientTypeIndex.WinForms, ISystemArguments.ClientTypeIndex.WebClient
                 mr = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     mr.Result = IMethodResult.MethodResultStatus.OK
                 Else
@@ -1053,7 +1053,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                     Return New MethodResult(IMethodResult.MethodResultStatus.OK)
                 Catch ex As Exception
                     If TypeOf (ex) Is SqlClient.SqlException Then
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

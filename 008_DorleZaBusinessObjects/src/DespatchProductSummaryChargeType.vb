@@ -573,6 +573,7 @@ Public Overrides Function SaveCheckedListData(datObject As IDataObject, parentOb
       Dim id As Integer = unCheckedValues(i)
 
       .ClearFilterParameters()
+      .Id("=") = id
       If RecordExists(args) Then
         EnforceDelete = True
         MethRes = DeleteRecordsByFilterArguments(args, False, True)
@@ -775,7 +776,7 @@ Public Overrides Overloads Function DeleteRecord(value As Object, broadCastEvent
 
       Dim MR As New MethodResult
       If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, MR.ErrorMessage) Then
-        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
         MR.Result = IMethodResult.MethodResultStatus.Successful
       Else
         MR.Result = IMethodResult.MethodResultStatus.Failed
@@ -837,7 +838,7 @@ Public Overrides Overloads Function DeleteRecord(value As Object, broadCastEvent
   Catch ex As Exception
     ' SQL errors with this code get the foreign-key constraint message built from the server
     ' text. Any other exception gets the generic delete message.
-    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
       Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
     End If
     Return New MethodResult("Error Deleting 'Despatch Product Summary Charge Type' Record: " & ex.Message, ex)

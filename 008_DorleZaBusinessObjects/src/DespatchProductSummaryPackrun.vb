@@ -677,8 +677,12 @@ Imports System.Linq.Expressions
         For i As Integer = 0 To checkedValues.Length - 1
             Dim checkedId As Integer = CInt(checkedValues(i))
             f.ClearFilterParameters()
+            f.DespatchProductSummaryId = myParentId
+            f.PackrunId = checkedId
             If Not RecordExists(f) Then
                 AddNew()
+                DespatchProductSummaryId = myParentId
+                PackrunId = checkedId
                 Dim mR = SaveRecord(False)
                 If mR.Result <> IMethodResult.MethodResultStatus.Successful Then
                     Return mR
@@ -689,6 +693,8 @@ Imports System.Linq.Expressions
         For i As Integer = 0 To unCheckedValues.Length - 1
             Dim unCheckedId As Integer = CInt(unCheckedValues(i))
             f.ClearFilterParameters()
+            f.DespatchProductSummaryId = myParentId
+            f.PackrunId = unCheckedId
             If RecordExists(f) Then
                 EnforceDelete = True
                 Dim mR = DeleteRecordsByFilterArguments(f, True, True)
@@ -847,7 +853,7 @@ Imports System.Linq.Expressions
                 mthR = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mthR.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     mthR.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -903,9 +909,9 @@ Imports System.Linq.Expressions
             ' Everything else gets the generic message below.
             If TypeOf ex Is SqlClient.SqlException Then
                 'ms-help://MS.MSSQLSVR.v9.en/mssql9/html/7bd3c3ba-e9b3-4151-b435-a080f44025cd.htm
-                ' ReferenceError -2146232060 when system deleting records that are constrained by foreign key
+                ' ReferenceError 547 when system deleting records that are constrained by foreign key
                 Dim sEx As SqlClient.SqlException = CType(ex, SqlClient.SqlException)
-                If sEx.ErrorCode = -2146232060 Then
+                If sEx.Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If
@@ -1138,12 +1144,12 @@ Imports System.Linq.Expressions
                 groupBy = ""
                 orderBySQL = ""
                 sSelect = "SELECT  " & DespatchProductSummaryPackrun.TABLE_NAME & ".DespatchProductSummaryPackrunId As [ID]" _
-                        & ", [dbo].[DespatchProductSummary]." _
+                        & ", [dbo].[DespatchProductSummary]." & DespatchProductSummary.DISPLAY_FIELDNAME _
                         & " AS [Despatch Product Summary]" _
                         & " FROM " & DespatchProductSummaryPackrun.TABLE_NAME _
                         & "  LEFT OUTER JOIN [dbo].[DespatchProductSummary] ON " _
                         & DespatchProductSummaryPackrun.TABLE_NAME & ".DespatchProductSummaryId = [dbo].[DespatchProductSummary].DespatchProductSummaryId"
-                orderBySQL = " ORDER BY dbo.DespatchProductSummary." _
+                orderBySQL = " ORDER BY dbo.DespatchProductSummary." & DespatchProductSummary.DISPLAY_FIELDNAME _
                         & " ASC"
             Case Else
                 Throw New NotImplementedException("filterArgs.OptionalStringArgument not supported.")

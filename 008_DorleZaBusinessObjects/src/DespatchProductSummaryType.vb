@@ -468,6 +468,7 @@ Public Class DespatchProductSummaryType
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim lookupId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = lookupId
                         If Me.RecordExists(fa) Then
                             Me.EnforceDelete = True
                             Dim myResult As Torvovia.Interfaces.IMethodResult = Me.DeleteRecordsByFilterArguments(fa, False, True)
@@ -641,7 +642,7 @@ Public Class DespatchProductSummaryType
             Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WinForm, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WebForm
                 Dim myResult As New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.VE_DELETE, Me.ID)
+                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.VE_DELETE, value)
                     myResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK
                 Else
                     myResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.DataProviderError
@@ -693,14 +694,13 @@ Public Class DespatchProductSummaryType
                     Me.RecordIsDeleted = True
                     Me.DeleteRecordAudit()
 
-                    ' This path broadcasts the value that was passed in, while the data provider
-                    ' path broadcasts Me.ID.
+                    ' This path, like the data provider path, broadcasts the value that was passed in.
                     If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.VE_DELETE, value)
 
                     Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK)
                 Catch ex As Exception
                     Dim sqlEx As System.Data.SqlClient.SqlException = TryCast(ex, System.Data.SqlClient.SqlException)
-                    If sqlEx IsNot Nothing AndAlso sqlEx.ErrorCode = -2146232060 Then  'ForeignKey violation
+                    If sqlEx IsNot Nothing AndAlso sqlEx.Number = 547 Then  'ForeignKey violation
                         Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New Torvovia.Core.MethodResult("Error Deleting 'Despatch Product Summary Type' Record: " & ex.Message, ex)

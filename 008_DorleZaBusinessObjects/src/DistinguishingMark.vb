@@ -495,6 +495,7 @@ Public Class DistinguishingMark
                     For ix As Integer = 0 To checkedValues.Length - 1
                         Dim childId As Integer = CType(checkedValues(ix), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = childId
                         If Not Me.RecordExists(fArgs) Then
                             Me.AddNew()
                             Dim result As IMethodResult = Me.SaveRecord(False)
@@ -506,6 +507,7 @@ Public Class DistinguishingMark
                     For ix As Integer = 0 To unCheckedValues.Length - 1
                         Dim childId As Integer = CType(unCheckedValues(ix), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = childId
                         If Me.RecordExists(fArgs) Then
                             Me.EnforceDelete = True
                             Dim result As IMethodResult = Me.DeleteRecordsByFilterArguments(fArgs, False, True)
@@ -680,7 +682,7 @@ Public Class DistinguishingMark
             Case ISystemArguments.ClientTypeIndex.AppServer, ISystemArguments.ClientTypeIndex.Scheduler
                 methodResult = New MethodResult
                 If (mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, methodResult.ErrorMessage)) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     methodResult.Result = IMethodResult.MethodResultStatus.Succeeded
                 Else
                     methodResult.Result = IMethodResult.MethodResultStatus.Failed
@@ -734,10 +736,10 @@ Public Class DistinguishingMark
                     Return New MethodResult(IMethodResult.MethodResultStatus.Succeeded)
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is reported through the foreign-key
+                    ' A SqlException with this Number is reported through the foreign-key
                     ' message builder. Any other failure returns its own message wrapped with the
                     ' exception.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Distinguishing Mark' Record: " & ex.Message, ex)

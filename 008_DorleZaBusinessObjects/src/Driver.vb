@@ -613,6 +613,7 @@ Public Class Driver
                     For intIndex As Integer = 0 To unCheckedValues.Length - 1
                         childId = CInt(unCheckedValues(intIndex))
                         .ClearFilterParameters()
+                        .Id("=") = childId
 
                         If RecordExists(filtrArgs) Then
                             EnforceDelete = True
@@ -787,7 +788,7 @@ Public Class Driver
                 mthdResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mthdResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.rDelete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.rDelete, value)
                     End If
                     mthdResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -835,10 +836,10 @@ Public Class Driver
                     End If
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch sqEx As SqlClient.SqlException
-                    ' Only this exact ErrorCode gets the message built by
+                    ' Only this exact Number gets the message built by
                     ' CreateForeignKeyConstraintErrorMessage. Every other SQL error gets the
                     ' generic delete message.
-                    If sqEx.ErrorCode = -2146232060 Then
+                    If sqEx.Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(sqEx.Message), sqEx)
                     Else
                         Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & sqEx.Message, sqEx)

@@ -739,6 +739,7 @@ RadListFilter(True, 0)>
                     For ix As Integer = 0 To unCheckedValues.Length - 1
                         Dim value As Integer = CType(unCheckedValues(ix), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = value
                         ' EnforceDelete is set before the delete and is not reset afterwards,
                         ' so it stays True on this object after the loop.
                         If Me.RecordExists(myArgs) Then
@@ -955,7 +956,7 @@ RadListFilter(True, 0)>
                 Dim remoteResult As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, remoteResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     End If
                     remoteResult.Result = IMethodResult.MethodResultStatus.OK
                 Else
@@ -1008,10 +1009,10 @@ RadListFilter(True, 0)>
                     Return New MethodResult(IMethodResult.MethodResultStatus.OK)
                 Catch ex As Exception
                     If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                        ' An SqlException with this ErrorCode gets the foreign-key wording
+                        ' An SqlException with this Number gets the foreign-key wording
                         ' from CoreApplication. Every other exception gets the generic message
                         ' with ex.Message.
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

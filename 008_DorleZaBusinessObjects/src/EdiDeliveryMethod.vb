@@ -706,6 +706,7 @@ Public Class EdiDeliveryMethod
 				value = CInt(unCheckedValues(x))
 
 				.ClearFilterParameters()
+				.Id = value
 
 				If RecordExists(filterArgs) Then
 					' EnforceDelete stays set on this instance after the loop, so later
@@ -936,7 +937,7 @@ Public Class EdiDeliveryMethod
 
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, providerResult.ErrorMessage) Then
 					If broadCastEvents Then
-						Me.Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+						Me.Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
 					End If
 
 					providerResult.Result = MethodResultStatus.Success
@@ -993,8 +994,8 @@ Public Class EdiDeliveryMethod
 			Return New MethodResult(MethodResultStatus.Success)
 
 		Catch ex As Exception
-			If (TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060) Then
-				' A SqlException with this ErrorCode has its message reworded by
+			If (TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547) Then
+				' A SqlException with this Number has its message reworded by
 				' CreateForeignKeyConstraintErrorMessage. Other exceptions keep their raw message.
 				Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 			Else

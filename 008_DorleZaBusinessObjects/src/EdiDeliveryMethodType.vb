@@ -553,6 +553,7 @@ Public Class EdiDeliveryMethodType
                     For I As Int32 = 0 To (unCheckedValues.Length - 1)
                         itemId = CType(unCheckedValues(I), Int32)
                         .ClearFilterParameters()
+                        .Id("=") = itemId
 
                         If Me.RecordExists(iFilterArguments) Then
                             ' EnforceDelete stays True on this instance after the loop ends,
@@ -769,7 +770,7 @@ Public Class EdiDeliveryMethodType
                 result = New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
@@ -837,7 +838,7 @@ Public Class EdiDeliveryMethodType
                     Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         'An entity cannot be deleted because it is used in a relationship.
                         Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else

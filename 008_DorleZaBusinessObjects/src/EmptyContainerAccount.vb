@@ -576,6 +576,7 @@ Public Class EmptyContainerAccount
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim UncheckedValue As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = UncheckedValue
                         If RecordExists(filterArgs) = True Then
                             EnforceDelete = True            'Force record to be deleted regardless of whether or not it breaks referential integrity.
                             Dim oResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -744,7 +745,7 @@ Public Class EmptyContainerAccount
             Case ISystemArguments.ClientTypeIndex.RadWebClient, ISystemArguments.ClientTypeIndex.RadServerClient
                 Dim oResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, oResult.ErrorMessage) Then
-                    If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     oResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     oResult.Result = IMethodResult.MethodResultStatus.Failed
@@ -791,7 +792,7 @@ Public Class EmptyContainerAccount
 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As SqlClient.SqlException
-                    If ex.ErrorCode = -2146232060 Then '-2146232060 = numeric foreign key violation
+                    If ex.Number = 547 Then '547 = foreign key violation
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Empty Container Account' Record: " & ex.Message, ex)

@@ -688,6 +688,7 @@ Public Class EmptyContainerBalance
                     For idx = 0 To unCheckedValues.Length - 1
                         Dim uncheckedId As Integer = unCheckedValues(idx)
                         .ClearFilterParameters()
+                        .Id = uncheckedId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays True on this instance after the loop. Later
                             ' DeleteRecord calls then skip the soft-delete early return, and
@@ -885,7 +886,7 @@ Public Class EmptyContainerBalance
                 result = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.DeleteRec, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.DeleteRec, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -944,7 +945,7 @@ Public Class EmptyContainerBalance
 
                     ' Only a SqlException carrying this error code gets the foreign-key message.
                     ' Every other failure returns the generic message with the exception attached.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         'There is a foreign key constraint violated - return warning and not just a generic error
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage((ex.Message)), ex)
                     Else

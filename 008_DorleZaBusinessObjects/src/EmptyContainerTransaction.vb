@@ -887,6 +887,7 @@ Public Class EmptyContainerTransaction
 			For index = 0 To unCheckedValues.Length - 1
 				ObjIdToManage = CInt(unCheckedValues(index))
 				.ClearFilterParameters()
+				.Id("=") = ObjIdToManage
 				If RecordExists(selArgs) Then
 					' EnforceDelete stays set on this object after the loop, so later deletes
 					' through it also skip the soft-delete check.
@@ -1066,7 +1067,7 @@ Public Class EmptyContainerTransaction
 			Case ISystemArguments.ClientTypeIndex.WCF_Client, ISystemArguments.ClientTypeIndex.WCF_Server
 				results = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, results.ErrorMessage) Then
-					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.reDelete, Me.ID)
+					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.reDelete, value)
 					results.Result = MethodResultStatus.Successful
 					Return results
 				End If
@@ -1120,10 +1121,10 @@ Public Class EmptyContainerTransaction
 			If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.reDelete, value)
 			Return New MethodResult(MethodResultStatus.Successful)
 		Catch ex As Exception
-			' Only a SqlException with this particular ErrorCode gets the foreign-key wording.
+			' Only a SqlException with this particular Number gets the foreign-key wording.
 			' Every other failure gets the generic delete message.
 			If TypeOf ex Is SqlClient.SqlException Then
-				If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+				If CType(ex, SqlClient.SqlException).Number = 547 Then
 					Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 				End If
 			End If

@@ -712,6 +712,7 @@ Public Class EmptyContainerType
                 Dim thisId As Integer = CInt(unCheckedValues(i))
 
                 .ClearFilterParameters()
+                .Id = thisId
 
                 'check if the record with the particular child and parent id exists
                 If RecordExists(filterArgs) Then
@@ -991,7 +992,7 @@ Public Class EmptyContainerType
                 Dim rr As IMethodResult = New MethodResult()
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rr.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
 
                     rr.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -1056,8 +1057,8 @@ Public Class EmptyContainerType
 
         Catch Ex As Exception
             'check for foreign key exception on deleting 
-            If TypeOf Ex Is SqlException AndAlso DirectCast(Ex, SqlException).ErrorCode = -2146232060 Then
-                ' Only a SqlException with this ErrorCode gets the message from
+            If TypeOf Ex Is SqlException AndAlso DirectCast(Ex, SqlException).Number = 547 Then
+                ' Only a SqlException with this Number gets the message from
                 ' CreateForeignKeyConstraintErrorMessage. Every other failure is reported with
                 ' the generic text plus the exception message.
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(Ex.Message), Ex)

@@ -1217,6 +1217,7 @@ Public Class EntityAddress
             For i As Integer = 0 To unCheckedValues.Length - 1
                 With CInt(unCheckedValues(i))
                     filterArgs.ClearFilterParameters()
+                    filterArgs.Id("=") = CInt(unCheckedValues(i))
                     If RecordExists(filterArgs:=filterArgs) Then
                         EnforceDelete = True
                         Dim MethodResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -1425,7 +1426,7 @@ Public Class EntityAddress
                     Dim MethodResult As New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, MethodResult.ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                         End If
                         MethodResult.Result = IMethodResult.MethodResultStatus.Success
                     Else
@@ -1479,7 +1480,7 @@ Public Class EntityAddress
 
                     Catch ex As Exception
                         If TypeOf ex Is SqlClient.SqlException Then
-                            If DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                            If DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                             End If
                         End If

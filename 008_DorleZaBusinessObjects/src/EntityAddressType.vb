@@ -637,7 +637,7 @@ Public Class EntityAddressType : Inherits BaseBusinessClass : Implements IFileIm
         If mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.ServerSide Or mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.SecureClient Then
             Dim MethodResult1 As IMethodResult = New MethodResult
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, MethodResult1.ErrorMessage) Then
-                If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                 MethodResult1.Result = MethodResultStatus.Success
             Else
                 MethodResult1.Result = MethodResultStatus.ValidationError
@@ -651,10 +651,10 @@ Public Class EntityAddressType : Inherits BaseBusinessClass : Implements IFileIm
 
             ' A record whose DeletedDate is earlier than the server date returns Success here
             ' without touching the database, unless EnforceDelete is set.
-            If DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
-                Return New MethodResult(MethodResultStatus.Success)
-            ElseIf deleteResult.Result <> MethodResultStatus.Success Then
+            If deleteResult.Result <> MethodResultStatus.Success Then
                 Return deleteResult
+            ElseIf DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                Return New MethodResult(MethodResultStatus.Success)
             End If
 
             ' ignoreWarnings is forced to True here, whatever the caller passed.
@@ -687,7 +687,7 @@ Public Class EntityAddressType : Inherits BaseBusinessClass : Implements IFileIm
             Return New MethodResult(MethodResultStatus.Success)
         Catch ex As Exception
             If TypeOf (ex) Is System.Data.SqlClient.SqlException Then
-                If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -903,6 +903,7 @@ Public Class EntityBankAccount
           For i As Integer = 0 To unCheckedValues.Length - 1
             Dim childKey As Integer = CInt(unCheckedValues(i))
             .ClearFilterParameters()
+            .Id = childKey
             If RecordExists(filterArgs) Then
               EnforceDelete = True
               Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -1106,7 +1107,7 @@ Public Class EntityBankAccount
         Case ISystemArguments.ClientTypeIndex.WcfService, ISystemArguments.ClientTypeIndex.WebApi
           result = New MethodResult
           If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-            If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+            If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
             result.Result = IMethodResult.MethodResultStatus.Success
           Else
             result.Result = IMethodResult.MethodResultStatus.ProviderError
@@ -1139,10 +1140,10 @@ Public Class EntityBankAccount
             If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
           Catch ex As Exception
-            ' A SqlException with this ErrorCode gets the foreign-key-constraint message from
+            ' A SqlException with this Number gets the foreign-key-constraint message from
             ' CoreApplication. Any other failure gets the generic text, with the exception
             ' attached.
-            If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
               Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Entity Bank Account' Record: " & ex.Message, ex)

@@ -927,6 +927,7 @@ Public Class EntityCommunication
                     For i As Integer = 0 To unCheckedValues.Length - 1 'Delete the newly unchecked data values
                         iValue = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = iValue
                         If RecordExists(filter) Then
                             'Before we delete, enable the deletion of the record
                             EnforceDelete = True
@@ -1186,7 +1187,7 @@ Public Class EntityCommunication
                 mr = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     mr.Result = IMethodResult.MethodResultStatus.OK
                 Else
@@ -1268,8 +1269,8 @@ Public Class EntityCommunication
                         'It always returns 50000 for that Exception. I believe any RAISE ERROR
                         'number 50000 or higher will cause this error. So we should only rely
                         'on the standard SQL Server and ODBC errors being reported. Therefore
-                        ' I match based on the Sql Server ErrorCode returned for the exception.
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = &H80131904 Then
+                        ' I match based on the Sql Server Number returned for the exception.
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -649,6 +649,7 @@ Public Class EntityCommunicationType
         For i As Integer = 0 To unCheckedValues.Length - 1
             Dim value As Integer = CInt(unCheckedValues(i))
             args.ClearFilterParameters()
+            args.Id = value
             If RecordExists(args) = True Then
                 EnforceDelete = True 'need to enforce deletion of joining record   
                 Dim method As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)
@@ -835,7 +836,7 @@ Public Class EntityCommunicationType
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings,
                                                          EnforceDelete, method.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     method.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -885,11 +886,11 @@ Public Class EntityCommunicationType
 
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
         Catch ex As Exception
-            ' SQL errors with this specific ErrorCode are reported through the foreign-key
+            ' SQL errors with this specific Number are reported through the foreign-key
             ' constraint message. All other failures get the generic message below.
             If TypeOf ex Is SqlClient.SqlException Then
                 Dim sqlEx As SqlClient.SqlException = CType(ex, SqlClient.SqlException)
-                If sqlEx.ErrorCode = -2146232060 Then
+                If sqlEx.Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -958,7 +958,7 @@ Public Class EntityDocumentEmailAddress : Inherits Torvovia.Core.BaseBusinessCla
                    Dim prevResult As IMethodResult = New Torvovia.Core.MethodResult
                    If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, prevResult.ErrorMessage) Then
                        ' ** Raise a Torvovia Data Object Event for the Records changes. ** '
-                       If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Removed, ID)
+                       If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Removed, value)
 
                        prevResult.Result = IMethodResult.MethodResultStatus.Successful
                    Else
@@ -971,11 +971,11 @@ Public Class EntityDocumentEmailAddress : Inherits Torvovia.Core.BaseBusinessCla
                    Dim filterArgs As EntityDocumentEmailAddress.FilterArguments
                    Try
                        result = OpenRecord(value)
-                       If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (EnforceDelete = False) Then
+                       If (result.Result <> IMethodResult.MethodResultStatus.Successful) Then
+                           Return result
+                       ElseIf DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (EnforceDelete = False) Then
                            'it was already soft deleted
                            Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
-                       ElseIf (result.Result <> IMethodResult.MethodResultStatus.Successful) Then
-                           Return result
                        End If
 
                        ' DeleteRecordOK sets EnforceDelete to True on this object, and it stays
@@ -1007,11 +1007,11 @@ Public Class EntityDocumentEmailAddress : Inherits Torvovia.Core.BaseBusinessCla
                        Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
                    Catch ex As Exception
-                       ' SqlExceptions with this ErrorCode are reworded by
+                       ' SqlExceptions with this Number are reworded by
                        ' CreateForeignKeyConstraintErrorMessage. Every other failure gets the
                        ' generic text below.
                        If TypeOf (ex) Is SqlException Then
-                           If DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                           If DirectCast(ex, SqlException).Number = 547 Then
                                Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                            End If
                        End If

@@ -469,6 +469,7 @@ Partial Public Class EntityType
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim iChildId As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id = iChildId
                 If Me.RecordExists(args) Then
                     Me.EnforceDelete = True
                     ' EnforceDelete is set first so that records already marked deleted are still
@@ -624,7 +625,7 @@ Partial Public Class EntityType
                 With remoteMethod
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, .ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.DELETED, Me.ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.DELETED, value)
                         End If
                         .Result = IMethodResult.MethodResultStatus.SUCCESS
                     Else
@@ -681,7 +682,7 @@ Partial Public Class EntityType
         Catch ex As Exception
             ' A SqlException with this error code is turned into a foreign-key message for the
             ' user. Every other failure is reported with the raw exception message.
-            If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 
             Else

@@ -415,6 +415,7 @@ Public Class ExternalPackScan
                   Dim listId As Integer = unCheckedValues(i)
                   '    ... Delete record if it exists otherwise do nothing.
                   .ClearFilterParameters()
+                  .Id("=") = listId
                   If RecordExists(CType(filterArgs, IFilterArguments)) = True Then
                      Me.EnforceDelete = True
                      Dim result As IMethodResult = Me.DeleteRecordsByFilterArguments(CType(filterArgs, IFilterArguments), False, True)
@@ -564,7 +565,7 @@ Public Class ExternalPackScan
             Case ISystemArguments.ClientTypeIndex.WCF, ISystemArguments.ClientTypeIndex.WebApiService
                Dim rResult As New MethodResult
                If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, Me.EnforceDelete, rResult.ErrorMessage) Then
-                  If broadCastEvents Then Call Broadcast(IObjectEvents.zalbeRexAction.Deleting, ID)
+                  If broadCastEvents Then Call Broadcast(IObjectEvents.zalbeRexAction.Deleting, value)
                   rResult.Result = IMethodResult.MethodResultStatus.Good
                Else
                   rResult.Result = IMethodResult.MethodResultStatus.Exception
@@ -606,10 +607,10 @@ Public Class ExternalPackScan
                   Return New MethodResult(IMethodResult.MethodResultStatus.Good)
                Catch ex As Exception
                   If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                     ' ErrorCode is the HRESULT of the exception, not the SQL Server error
-                     ' number. Matching exceptions are reported with the foreign key constraint
+                     ' Number is the SQL Server error number, 547 for a constraint conflict.
+                     ' Matching exceptions are reported with the foreign key constraint
                      ' message.
-                     If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                     If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                      End If
                   End If

@@ -618,6 +618,7 @@ Public Class FacilityCostsTemplate
                     For child As Int32 = 0 To unCheckedValues.Length - 1
                         Dim checkedId As Int32 = CType(unCheckedValues(child), Int32)
                         .ClearFilterParameters()
+                        .Id("=") = checkedId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete is set on this object and stays set for every later
                             ' delete it performs.
@@ -812,7 +813,7 @@ Public Class FacilityCostsTemplate
                 methResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methResult.ErrorMessage) = True Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     methResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -867,7 +868,7 @@ Public Class FacilityCostsTemplate
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
                     If TypeOf ex Is SqlClient.SqlException Then
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

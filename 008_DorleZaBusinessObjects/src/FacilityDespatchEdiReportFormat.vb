@@ -469,6 +469,7 @@ Public Class FacilityDespatchEdiReportFormat
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim uncCheckedValuesCast As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id = uncCheckedValuesCast
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim res As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -607,7 +608,7 @@ Public Class FacilityDespatchEdiReportFormat
                 result = New MethodResult()
                 With result
                     If (mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage)) Then
-                        If (broadCastEvents) Then Me.Broadcast(IObjectEvents.zalbeRexAction.EXISTING_RECORD_DELETED, ID)
+                        If (broadCastEvents) Then Me.Broadcast(IObjectEvents.zalbeRexAction.EXISTING_RECORD_DELETED, value)
                         .Result = IMethodResult.MethodResultStatus.Success
                     Else
                         .Result = IMethodResult.MethodResultStatus.Failure
@@ -655,7 +656,7 @@ Public Class FacilityDespatchEdiReportFormat
         Catch ex As Exception
             'typical error messaage thrown here is (from exception k property)
             'The DELETE statement conflicted with the REFERENCE constraint "FK_InvoiceSend_EmailContact". The conflict occurred in database "fpmp", table "dbo.InvoiceSend", column 'EmailContactId'.
-            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult(String.Concat("Error Deleting '", ClassNameToText, "' Record: ", ex.Message), ex)

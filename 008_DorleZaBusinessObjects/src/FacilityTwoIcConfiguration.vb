@@ -843,7 +843,7 @@ Public Class FacilityTwoIcConfiguration
             Case ISystemArguments.ClientTypeIndex.WebServiceClient, ISystemArguments.ClientTypeIndex.WinCommFoundationClient
                 Dim mr = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mr.ErrorMessage) = True Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Remove, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Remove, value)
                     mr.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     mr.Result = IMethodResult.MethodResultStatus.Failed
@@ -859,10 +859,10 @@ Public Class FacilityTwoIcConfiguration
                     Dim mr As IMethodResult = OpenRecord(value)
 
                     'Check current record hasn't already been deleted
-                    If Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
-                        Return New MethodResult(IMethodResult.MethodResultStatus.Success)
-                    ElseIf mr.Result <> IMethodResult.MethodResultStatus.Success Then
+                    If mr.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return mr
+                    ElseIf Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+                        Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 
                     'Check constraints using OK functionality
@@ -901,7 +901,7 @@ Public Class FacilityTwoIcConfiguration
 
                 Catch ex As Exception
                     If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso
-                        CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Facility Two Ic Configuration' Record: " & ex.Message, ex)

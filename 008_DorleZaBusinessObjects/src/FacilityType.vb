@@ -591,6 +591,7 @@ Public Class FacilityType
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedId
                         If RecordExists(oFN) Then
                             EnforceDelete = True
                             Dim mr As IMethodResult = DeleteRecordsByFilterArguments(oFN, False, True)
@@ -800,7 +801,7 @@ Public Class FacilityType
                 ' ignoreWarnings and EnforceDelete.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.iDelete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.iDelete, value)
                     End If
                     mr.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -862,9 +863,9 @@ Public Class FacilityType
 
                 Catch ex As Exception
 
-                    ' Only SqlExceptions with this ErrorCode get the foreign-key wording from
+                    ' Only SqlExceptions with this Number get the foreign-key wording from
                     ' CoreApplication. Every other failure gets the generic delete message.
-                    If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult(String.Concat("Error Deleting '", "Facility Type", "' Record: ", ex.Message), ex)

@@ -455,6 +455,8 @@ End Function
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         iIn = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .FacilityId("=") = iOut
+                        .AppUserId("=") = iIn
                         If Me.RecordExists(filter) Then
                             EnforceDelete = True
                             Dim delResult As IMethodResult = DeleteRecordsByFilterArguments(filter, False, True)
@@ -591,7 +593,7 @@ SaveRecordDbCommandCreateAddParameters(myDb, myDbCommand, bIsInsert)
             Case ISystemArguments.ClientTypeIndex.Client, ISystemArguments.ClientTypeIndex.AppServer
                 Dim resultObject As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, resultObject.ErrorMessage) = True Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     ' On Client and AppServer the provider does the delete, and the local
                     ' checks, children and audit are not run here.
                     resultObject.Result = IMethodResult.MethodResultStatus.Successful
@@ -629,9 +631,9 @@ SaveRecordDbCommandCreateAddParameters(myDb, myDbCommand, bIsInsert)
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value) ' I changed this from Me.ID. as I want the one done when Open errors out to be broadcast - wiill test whether I get an infinite loop.
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is reported through the application's
+                    ' A SqlException with this Number is reported through the application's
                     ' foreign key message instead of the raw database text.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

@@ -438,6 +438,7 @@ Imports System.Data.Common
                         thisId = CInt(unCheckedValues(i))
 
                         .ClearFilterParameters()
+                        .Id = thisId
                         If Me.RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             mResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -610,7 +611,7 @@ Imports System.Data.Common
                 Dim ok As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result2.ErrorMessage)
                 If ok Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result2.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -671,7 +672,7 @@ Imports System.Data.Common
 
                     result = New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         result = New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         result = New MethodResult("Error Deleting 'Field Pack Quality' Record: " & ex.Message, ex)

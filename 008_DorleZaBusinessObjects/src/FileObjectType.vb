@@ -942,6 +942,7 @@ Public Class FileObjectType
                     Dim fileObjectTypeId As Integer = unCheckedValues(i)
 
                     filterArgs.ClearFilterParameters()
+                    filterArgs.Id("=") = fileObjectTypeId
 
                     If Me.RecordExists(filterArgs) Then
 
@@ -1258,7 +1259,7 @@ Public Class FileObjectType
                                                          EnforceDelete,
                                                          serverSaveResult.ErrorMessage) Then
 
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, value)
                     serverSaveResult.Result = IMethodResult.MethodResultStatus.OK
 
                 Else
@@ -1356,7 +1357,7 @@ Public Class FileObjectType
                     ' ************************************************
                     If TypeOf Exp Is SqlClient.SqlException Then
                         With CType(Exp, SqlClient.SqlException)
-                            If .ErrorCode = -2146232060 Then
+                            If .Number = 547 Then
                                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(Exp.Message), Exp)
                             End If
                         End With

@@ -674,6 +674,7 @@ Public Class FixedLabelTemplate
 					For cnt = 0 To unCheckedValues.Length - 1
 						Dim value As Integer = CInt(unCheckedValues(cnt))
 						.ClearFilterParameters()
+						.Id("=") = value
 						If RecordExists(filterArgs) Then
 							Dim iResult As IMethodResult
 							EnforceDelete = True
@@ -910,7 +911,7 @@ Public Class FixedLabelTemplate
 				Dim oResMethod As New MethodResult                                
                    If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, oResMethod.ErrorMessage) = True Then
 					If broadCastEvents Then
-						Broadcast(IObjectEvents.zalbeRexAction.rDeleteData, Me.ID)
+						Broadcast(IObjectEvents.zalbeRexAction.rDeleteData, value)
 					End If
 					oResMethod.Result = MethodResultStatus.Successful
 				Else
@@ -962,7 +963,7 @@ Public Class FixedLabelTemplate
 					Return New MethodResult(MethodResultStatus.Successful)
 
 				Catch ex As Exception
-                       If (TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060) Then
+                       If (TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547) Then
                            oResult = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                            Return oResult
                        End If

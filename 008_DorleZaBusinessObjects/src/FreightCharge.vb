@@ -623,6 +623,7 @@ Public Class FreightCharge
                 Dim lValue As Integer = CType(unCheckedValues(lUnCheckCount), Integer)
 
                 .ClearFilterParameters()
+                .Id = lValue
 
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
@@ -840,7 +841,7 @@ Public Class FreightCharge
                 Dim rtn As New MethodResult
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rtn.ErrorMessage) = True Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete_record, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete_record, value)
                     rtn.Result = IMethodResult.MethodResultStatus.success
                 Else
                     rtn.Result = IMethodResult.MethodResultStatus.results_error
@@ -894,10 +895,10 @@ Public Class FreightCharge
             Result = New MethodResult(MethodResultStatus.Success)
 
         Catch Ex As Exception
-            ' An SqlException with this ErrorCode gets a message built by
+            ' An SqlException with this Number gets a message built by
             ' CreateForeignKeyConstraintErrorMessage. Every other exception becomes a generic
             ' delete error.
-            If TypeOf Ex Is SqlClient.SqlException AndAlso CType(Ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf Ex Is SqlClient.SqlException AndAlso CType(Ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(Ex.Message), Ex)
             Else
                 Result = New MethodResult("Error Deleting 'Freight Charge' Record: " & Ex.Message, Ex)

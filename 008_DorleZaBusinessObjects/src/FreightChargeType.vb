@@ -603,6 +603,7 @@ Imports System.IO
                     For i As Integer = 0 To iMax
                         intChildKey = CInt(unCheckedValues(i)) '' Child Key Array
                         .ClearFilterParameters()
+                        .Id("=") = intChildKey
                         If RecordExists(f) Then
                             EnforceDelete = True
                             Dim dr As IMethodResult = DeleteRecordsByFilterArguments(f, False, True)
@@ -774,7 +775,7 @@ Imports System.IO
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = MethodResultStatus.Success
                 Else

@@ -623,6 +623,7 @@
 			For index = 0 To unCheckedValues.Length - 1
                 Dim v As Integer = CType(unCheckedValues(index), Integer)
                 .ClearFilterParameters()
+                .Id("=") = v
                 If Not Me.RecordExists(f) Then Continue For
                 Me.EnforceDelete = True
                 Dim result As Torvovia.Interfaces.IMethodResult = Me.DeleteRecordsByFilterArguments(f, False, True)
@@ -793,7 +794,7 @@
                 ' provider failure is reported as AddDuplicateFailure.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, MyBase.EnforceDelete, methodResultWebService.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, ID)
+                        Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     methodResultWebService.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Completed
                 Else
@@ -843,7 +844,7 @@
 		Catch ex As Exception
 			' A SQL exception with this error code is reported through the foreign-key constraint
 			' message. Any other exception gets the generic delete error.
-			If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+			If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
 				Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 			End If
 			Return New Torvovia.Core.MethodResult("Error Deleting 'Freight Edi Export Format' Record: " & ex.Message, ex)

@@ -544,6 +544,7 @@ Imports System.Runtime.Serialization
                     For x As Integer = 0 To unCheckedValues.Length - 1
                         vId = CInt(unCheckedValues(x))
                         .ClearFilterParameters()
+                        .Id("=") = vId
                         ' Check if a record is already there
                         If RecordExists(f) Then
                             ' Remove this record
@@ -707,7 +708,7 @@ Imports System.Runtime.Serialization
                 Dim mr As New MethodResult
                 If oDalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mr.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.rsDelete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.rsDelete, value)
                     End If
                     mr.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -760,10 +761,10 @@ Imports System.Runtime.Serialization
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
                     If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                        ' SqlExceptions with this ErrorCode are reported through
+                        ' SqlExceptions with this Number are reported through
                         ' CreateForeignKeyConstraintErrorMessage. All other errors fall through to
                         ' the generic message below.
-                        If DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             '"DELETE statement conflicted with the REFERENCE constraint"
                             Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If

@@ -1138,6 +1138,7 @@ Public Class FreightLeg
 
                 ' Create a new record...remove and filters set previously 
                 .ClearFilterParameters()
+                .Id = unCheckedId
 
                 ' check if record is in db 
                 If Me.RecordExists(filterArgs) Then
@@ -1360,7 +1361,7 @@ Public Class FreightLeg
                 ret = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, ret.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     ret.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -1419,10 +1420,10 @@ Public Class FreightLeg
 
         Catch ex As Exception
             If TypeOf ex Is SqlClient.SqlException Then
-                ' A SqlException with this ErrorCode is reported through
+                ' A SqlException with this Number is reported through
                 ' CreateForeignKeyConstraintErrorMessage. Every other failure gets the generic
                 ' "Error Deleting" text.
-                If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 Else
                     Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

@@ -698,6 +698,7 @@ Public Class FreightLegInvoice
 					For I As Integer = 0 To unCheckedValues.Length - 1
 						Dim childValue As Integer = CInt(unCheckedValues(I))
 						.ClearFilterParameters()
+						.Id = childValue
 						If RecordExists(args) Then
 							' Set .DELETED on all records where values have been unselected by the user ...
 							EnforceDelete = True
@@ -917,7 +918,7 @@ Public Class FreightLegInvoice
 			Case ISystemArguments.ClientTypeIndex.CLIENT_YODAAPI, ISystemArguments.ClientTypeIndex.CLIENT_PORTAL
 				Dim result As New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.ACTION_DELETE, ID)
+					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.ACTION_DELETE, value)
 					result.Result = IMethodResult.MethodResultStatus.METHODRESULT_SUCCESS
 				Else
 					result.Result = IMethodResult.MethodResultStatus.METHODRESULT_EXCEPTION_ERROR
@@ -968,7 +969,7 @@ Public Class FreightLegInvoice
 					' This SqlException error code is turned into the foreign-key constraint
 					' message from CoreApplication. Every other failure gets the generic delete
 					' message.
-					If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+					If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					Else
 						Return New MethodResult("Error Deleting 'Freight Leg Invoice' Record: " & ex.Message, ex)

@@ -642,6 +642,7 @@ Public Class FreightLegTemplate
                     For ix As Integer = 0 To unCheckedValues.Length - 1
                         Dim iVal As Integer = unCheckedValues(ix)
                         .ClearFilterParameters()
+                        .Id = iVal
 
                         If RecordExists(iTestOld) = True Then
                             EnforceDelete = True
@@ -842,7 +843,7 @@ Public Class FreightLegTemplate
                 Dim iMeth As New MethodResult
                 Dim iResult As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, iMeth.ErrorMessage)
                 If iResult = True Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     iMeth.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     iMeth.Result = IMethodResult.MethodResultStatus.FunctionalFailure
@@ -888,10 +889,10 @@ Public Class FreightLegTemplate
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
                     If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                        ' A SqlException with this ErrorCode is reported through
+                        ' A SqlException with this Number is reported through
                         ' CoreApplication's foreign key message; any other exception gets the
                         ' generic text followed by its own message.
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = &H80131904 Then
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -530,6 +530,7 @@ Public Class FreightLegTemplateSet
                 Dim existingId As Integer = unCheckedValues(i)
 
                 .ClearFilterParameters()
+                .Id("=") = existingId
                 If RecordExists(args) Then
                     '   Record has been unchecked.  Delete the record.
                     EnforceDelete = True
@@ -719,7 +720,7 @@ Public Class FreightLegTemplateSet
             Case ISystemArguments.ClientTypeIndex.WebClient, ISystemArguments.ClientTypeIndex.WinClient
                 Dim result2 As New Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result2.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID())
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     result2.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     result2.Result = IMethodResult.MethodResultStatus.Failed
@@ -782,7 +783,7 @@ Public Class FreightLegTemplateSet
         Catch errDeleting As Exception
             '    Evaluate the specific exception and send the user friendly message if primary key exists
             If TypeOf errDeleting Is SqlClient.SqlException Then
-                If CType(errDeleting, Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(errDeleting, Data.SqlClient.SqlException).Number = 547 Then
                     Return New Core.MethodResult(Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(errDeleting.Message), errDeleting)
                 End If
             End If

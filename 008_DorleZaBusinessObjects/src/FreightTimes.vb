@@ -588,6 +588,7 @@ Imports DorleZa.FreshPlatformApiCommunication.FreshPlatformApiEnums
                         lCheckedValue = CType(unCheckedValues(parseIndex), Integer)
 
                         .ClearFilterParameters()
+                        .Id = lCheckedValue
 
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
@@ -755,7 +756,7 @@ Imports DorleZa.FreshPlatformApiCommunication.FreshPlatformApiEnums
             Case ISystemArguments.ClientTypeIndex.RadThick, ISystemArguments.ClientTypeIndex.RadThin
                 lenClientTypeResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, lenClientTypeResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.rDeleteRecord, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.rDeleteRecord, value)
                     lenClientTypeResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     lenClientTypeResult.Result = IMethodResult.MethodResultStatus.ServerError
@@ -802,10 +803,10 @@ Imports DorleZa.FreshPlatformApiCommunication.FreshPlatformApiEnums
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
                     If TypeOf (ex) Is SqlClient.SqlException Then
-                        ' An SqlException with this ErrorCode gets the message built by
+                        ' An SqlException with this Number gets the message built by
                         ' CreateForeignKeyConstraintErrorMessage; every other failure gets the
                         ' generic message with ex.Message appended.
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(Torvovia.Core.CoreApplication _
                              .CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If

@@ -1038,7 +1038,7 @@ Public Class FreshInsightsDataConfiguration
                 Dim methodResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, value)
                     End If
                     methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK
                 Else
@@ -1110,7 +1110,7 @@ Public Class FreshInsightsDataConfiguration
 
                 Catch ex As Exception
 
-                    If TypeOf (ex) Is SqlException AndAlso (CType(ex, SqlException)).ErrorCode = &H80131904 Then
+                    If TypeOf (ex) Is SqlException AndAlso (CType(ex, SqlException)).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Fresh Insights Data Configuration' Record: " & ex.Message, ex)

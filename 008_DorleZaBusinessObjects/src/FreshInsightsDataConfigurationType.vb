@@ -479,6 +479,7 @@ Public Class FreshInsightsDataConfigurationType
             For i = 0 To unCheckedValues.Length - 1
                 itmId = unCheckedValues(i)
                 .ClearFilterParameters()
+                .Id = itmId
                 If RecordExists(oArgs) = True Then
                     EnforceDelete = True
                     Dim oResult As IMethodResult = DeleteRecordsByFilterArguments(oArgs, False, True)
@@ -657,7 +658,7 @@ Public Class FreshInsightsDataConfigurationType
                 Dim deleteResult As IMethodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, deleteResult.ErrorMessage) = True Then
                     If broadCastEvents = True Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     deleteResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -676,11 +677,11 @@ Public Class FreshInsightsDataConfigurationType
             ' A DeletedDate earlier than the server's current date counts as already deleted, and
             ' the call succeeds without running anything. EnforceDelete forces the delete to go
             ' ahead anyway.
-            If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
+            If result.Result <> IMethodResult.MethodResultStatus.Successful Then
+                Return result
+            ElseIf (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
                 'already deleted
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
-            ElseIf result.Result <> IMethodResult.MethodResultStatus.Successful Then
-                Return result
             End If
 
             ' Steps run in order: permission check, then children, then this row. If any step is
@@ -720,9 +721,9 @@ Public Class FreshInsightsDataConfigurationType
 
         Catch Ex As Exception
 
-            ' Only a SqlException with this exact ErrorCode gets the foreign-key message. Any
+            ' Only a SqlException with this exact Number gets the foreign-key message. Any
             ' other exception is reported with the generic delete message.
-            If TypeOf Ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(Ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf Ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(Ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 result = New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(Ex.Message), Ex)
             Else
                 result = New MethodResult("Error Deleting 'Fresh Insights Data Configuration Type' Record: " & Ex.Message, Ex)

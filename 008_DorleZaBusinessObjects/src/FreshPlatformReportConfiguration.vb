@@ -871,7 +871,7 @@ Public Class FreshPlatformReportConfiguration
         If mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.Service OrElse mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.Web Then
             Dim providerResult As IMethodResult = New MethodResult
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
-                If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.rsDelete, ID)
+                If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.rsDelete, value)
                 providerResult.Result = IMethodResult.MethodResultStatus.OK
             Else
                 providerResult.Result = IMethodResult.MethodResultStatus.SystemError
@@ -917,7 +917,7 @@ Public Class FreshPlatformReportConfiguration
             If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.rsDelete, value)
             Return New MethodResult(IMethodResult.MethodResultStatus.OK)
         Catch ex As Exception
-            If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 ' This exception is because the record is referenced by a foreign key 
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If

@@ -1040,7 +1040,7 @@ Public Class FreshPlatformReportFilter
             Case CType(ISystemArguments.ClientTypeIndex.WindowsService, ISystemArguments.ClientTypeIndex), ISystemArguments.ClientTypeIndex.WindowsServiceJustWCF
                 Dim r As New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, r.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.EventActionDelete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.EventActionDelete, value)
                     r.Result = MethodResultStatus.Ok
                 Else
                     r.Result = MethodResultStatus.ReadError
@@ -1055,10 +1055,10 @@ Public Class FreshPlatformReportFilter
                     Dim r As IMethodResult = OpenRecord(value)
                     ' When the opened DeletedDate is earlier than the server date and
                     ' EnforceDelete is off, the call returns OK and nothing is deleted.
-                    If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
-                        Return New MethodResult(MethodResultStatus.Ok)
-                    ElseIf r.Result <> MethodResultStatus.Ok Then
+                    If r.Result <> MethodResultStatus.Ok Then
                         Return r
+                    ElseIf (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
+                        Return New MethodResult(MethodResultStatus.Ok)
                     End If
 
                     ' DeleteRecordOK is always called with True here, so warnings never stop
@@ -1088,10 +1088,10 @@ Public Class FreshPlatformReportFilter
                     Return New MethodResult(MethodResultStatus.Ok)
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode gets its message from
+                    ' A SqlException with this Number gets its message from
                     ' CreateForeignKeyConstraintErrorMessage. Every other failure gets the
                     ' generic text with the exception attached.
-                    If (TypeOf ex Is SqlException) AndAlso (DirectCast(ex, SqlException).ErrorCode = -2146232060) Then
+                    If (TypeOf ex Is SqlException) AndAlso (DirectCast(ex, SqlException).Number = 547) Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting '" & FreshPlatformReportFilter.ClassNameToText & "' Record: " & ex.Message, ex)

@@ -583,6 +583,7 @@ Imports Torvovia.Interfaces
                     For j As Integer = 0 To unCheckedValues.Length - 1
                         Dim intChildId As Integer = CInt(unCheckedValues(j))
                         .ClearFilterParameters()
+                        .Id = intChildId
                         If Me.RecordExists(filterArgs) Then
                             ' EnforceDelete is set on this object and stays set after the
                             ' loop, so later deletes through this object also see it.
@@ -785,7 +786,7 @@ Imports Torvovia.Interfaces
 
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, deleteResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     deleteResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -851,9 +852,9 @@ Imports Torvovia.Interfaces
                 Catch ex As Exception
                     If TypeOf ex Is SqlException Then
                         Dim sqlEx As SqlException = CType(ex, SqlException)
-                        ' Only SQL errors with this ErrorCode get the foreign-key wording.
+                        ' Only SQL errors with this Number get the foreign-key wording.
                         ' Every other failure gets the generic message below.
-                        If sqlEx.ErrorCode = -2146232060 Then
+                        If sqlEx.Number = 547 Then
                             Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -560,6 +560,7 @@ Public Class FreshPlatformReportFilterType
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedId
                         If RecordExists(args) Then
                             EnforceDelete = True
                             ' The first failed delete is returned, and the remaining unchecked
@@ -761,7 +762,7 @@ Public Class FreshPlatformReportFilterType
                 With outcomeResult
                     If CType(mSysArgs.DalvaVanProvider, IDalvaVanProvider).DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, ID)
+                            Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, value)
                         End If
                         .Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful
                     Else
@@ -828,9 +829,9 @@ Public Class FreshPlatformReportFilterType
 
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode gets the foreign-key message. Any other
+                    ' A SqlException with this Number gets the foreign-key message. Any other
                     ' failure gets generic text that includes ex.Message.
-                    If TypeOf ex Is Data.SqlClient.SqlException AndAlso CType(ex, Data.SqlClient.SqlException).ErrorCode = &H80131904 Then
+                    If TypeOf ex Is Data.SqlClient.SqlException AndAlso CType(ex, Data.SqlClient.SqlException).Number = 547 Then
                         Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New Torvovia.Core.MethodResult("Error Deleting 'Fresh Platform Report Filter Type' Record: " & ex.Message, ex)

@@ -645,6 +645,7 @@ Public Class FruitLabel
             For iCount As Integer = 0 To unCheckedValues.Length - 1
                 Dim unCheckedIdValue As Integer = CInt(unCheckedValues(iCount))
                 .ClearFilterParameters()
+                .Id = unCheckedIdValue
                 If RecordExists(filterArgs) Then
                     Dim rc As Torvovia.Interfaces.IMethodResult
                     Me.EnforceDelete = True
@@ -864,7 +865,7 @@ Public Class FruitLabel
                                                              Me.EnforceDelete,
                                                              .ErrorMessage) Then
                         If broadCastEvents Then
-                            Me.Broadcast(IObjectEvents.zalbeRexAction.DELETE, ID)
+                            Me.Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                         End If
                         .Result = IMethodResult.MethodResultStatus.OK
                     Else
@@ -919,9 +920,9 @@ Public Class FruitLabel
 
         Catch ex As Exception
             If TypeOf ex Is SqlClient.SqlException Then
-                ' Only a SqlException with this ErrorCode gets the foreign-key message. Every
+                ' Only a SqlException with this Number gets the foreign-key message. Every
                 ' other failure gets the generic text with the exception message appended.
-                If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, SqlClient.SqlException).Number = 547 Then
                     Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -449,6 +449,7 @@ Imports System.Runtime.Serialization
 				' Ensure the record we are querying exists before attempting to delete it.
 
 				.ClearFilterParameters()
+				.Id("=") = value
 				If RecordExists(filterArgs) Then
 					EnforceDelete = True   ' This flags the fact that we "really, really" want to delete this record.
 					SaveResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -613,7 +614,7 @@ Imports System.Runtime.Serialization
 				Dim MethodResult As New Torvovia.Core.MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, MethodResult.ErrorMessage) Then
 					If broadCastEvents Then
-						Broadcast(IObjectEvents.zalbeRexAction.DeleteAction, ID)
+						Broadcast(IObjectEvents.zalbeRexAction.DeleteAction, value)
 					End If
 					MethodResult.Result = IMethodResult.MethodResultStatus.Success
 				Else
@@ -675,9 +676,9 @@ Imports System.Runtime.Serialization
 			Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
 		Catch ex As Exception
-			' SqlExceptions with this ErrorCode get a foreign-key constraint message built from
+			' SqlExceptions with this Number get a foreign-key constraint message built from
 			' the server text; any other failure keeps the raw message.
-			If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+			If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
 				Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 			Else
 				Return New MethodResult("Error Deleting 'Functionality' Record: " & ex.Message, ex)

@@ -833,6 +833,7 @@ Public Class GSTRate
 
                         Dim unCheckedId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedId
                         If RecordExists(CType(filterArgs, IFilterArguments)) Then
                             ' EnforceDelete stays True on this instance after the loop, so
                             ' later DeleteRecord calls on it skip the already-deleted
@@ -1036,7 +1037,7 @@ Public Class GSTRate
                 Dim radMethodResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, radMethodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     radMethodResult.Result = IMethodResult.MethodResultStatus.Success
 
@@ -1099,7 +1100,7 @@ Public Class GSTRate
                     ' Use a variable (Exception type) to determine if we have a Foreign Key (FK)
                     ' Constraint error
 
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
 

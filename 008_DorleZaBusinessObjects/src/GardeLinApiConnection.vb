@@ -802,7 +802,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
                Dim _methodResultSave As New Torvovia.Core.MethodResult
                If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, _methodResultSave.ErrorMessage) = True Then
                    If broadCastEvents = True Then
-                       Broadcast(IObjectEvents.zalbeRexAction.ItemDeleted, Me.ID)
+                       Broadcast(IObjectEvents.zalbeRexAction.ItemDeleted, value)
                    End If
                    _methodResultSave.Result = IMethodResult.MethodResultStatus.Success
                Else
@@ -851,7 +851,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
                        ' Only this error code gets the foreign-key message from
                        ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the
                        ' generic deleting message.
-                       If sqlEx.ErrorCode = -2146232060 Then
+                       If sqlEx.Number = 547 Then
                            Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                        End If
                    End If

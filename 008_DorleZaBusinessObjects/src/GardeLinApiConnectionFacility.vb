@@ -515,6 +515,7 @@ Public Class GardeLinApiConnectionFacility : Inherits Torvovia.Core.BaseBusiness
           For n As Integer = 0 To unCheckedValues.Length - 1
             Dim unCheckedValue As Integer = unCheckedValues(n)
             .ClearFilterParameters()
+            .Id = unCheckedValue
             If RecordExists(dFilter) Then
               ' EnforceDelete stays True on this instance after the method returns, which
               ' changes later DeleteRecord and delete-filter behaviour.
@@ -655,7 +656,7 @@ Public Class GardeLinApiConnectionFacility : Inherits Torvovia.Core.BaseBusiness
 
         Dim result As IMethodResult = New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete, Me.ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete, value)
           result.Result = IMethodResult.MethodResultStatus.OK
         Else
           result.Result = IMethodResult.MethodResultStatus.RestServiceAccessError
@@ -702,7 +703,7 @@ Public Class GardeLinApiConnectionFacility : Inherits Torvovia.Core.BaseBusiness
         Catch objException As Exception
 
           If TypeOf objException Is SqlClient.SqlException Then
-            If DirectCast(objException, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If DirectCast(objException, SqlClient.SqlException).Number = 547 Then
               Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(objException.Message), objException)
             End If
           End If

@@ -511,6 +511,7 @@ Imports System.Data.Common
                     For recordSelect As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedValue As Integer = CInt(unCheckedValues(recordSelect))
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedValue
                         If Me.RecordExists(filterArgs:=CType(filterArgs, IFilterArguments)) Then
                             ' EnforceDelete stays True on this instance after the loop. Later
                             ' DeleteRecord calls on it skip the already-deleted shortcut, and
@@ -672,7 +673,7 @@ Imports System.Data.Common
                     Dim dataResult = New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, dataResult.ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.ActionDelete, Me.ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.ActionDelete, value)
                         End If
                         dataResult.Result = IMethodResult.MethodResultStatus.Successful
                     Else
@@ -726,10 +727,10 @@ Imports System.Data.Common
 
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     Catch ex As Exception
-                        ' Only a SqlException with this ErrorCode gets the foreign key message
+                        ' Only a SqlException with this Number gets the foreign key message
                         ' built by CoreApplication. Every other exception is returned with the
                         ' generic text plus the original message.
-                        If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         Else
                             Return New MethodResult("Error Deleting 'GardeLin Api Connection Marketer' Record: " & ex.Message, ex)

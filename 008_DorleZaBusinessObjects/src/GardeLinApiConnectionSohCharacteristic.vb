@@ -769,7 +769,7 @@ Public Class GardeLinApiConnectionSohCharacteristic
             Case ISystemArguments.ClientTypeIndex.WebHostedApp, ISystemArguments.ClientTypeIndex.DesktopApp
                 Dim providerResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     providerResult.Result = MethodResultStatus.Ok
                 Else
                     providerResult.Result = MethodResultStatus.ProviderError
@@ -828,7 +828,7 @@ Public Class GardeLinApiConnectionSohCharacteristic
                     'SQL2005 error code to display is "The DELETE statement conflicted with the SAME TABLE REFERENCE constraint 'constraintname'"
                     If TypeOf ex Is SqlClient.SqlException Then
                         Dim sqlEx As SqlClient.SqlException = CType(ex, SqlClient.SqlException)
-                        If sqlEx.ErrorCode = -2146232060 Then
+                        If sqlEx.Number = 547 Then
                             res = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         Else
                             res = New MethodResult("Error Deleting 'GardeLin Api Connection Soh Characteristic' Record: " & ex.Message, ex)

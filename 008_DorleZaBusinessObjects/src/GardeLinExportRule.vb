@@ -441,6 +441,7 @@ Public Class GardeLinExportRule
             myId = CInt(unCheckedValues(count))
             With myFilterArgs
                 .ClearFilterParameters()
+                .Id("=") = myId
                 If Me.RecordExists(myFilterArgs) Then
                     Me.EnforceDelete = True
                     Dim myMethodResult = Me.DeleteRecordsByFilterArguments(myFilterArgs, False, True)
@@ -604,7 +605,7 @@ Public Class GardeLinExportRule
             Case ISystemArguments.ClientTypeIndex.Azure, ISystemArguments.ClientTypeIndex.SilverLight
                 Dim result As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     result.Result = IMethodResult.MethodResultStatus.Failed
@@ -646,12 +647,12 @@ Public Class GardeLinExportRule
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
         Catch ex As Exception
-            ' A SqlException with this ErrorCode gets its message rewritten by
+            ' A SqlException with this Number gets its message rewritten by
             ' CoreApplication.CreateForeignKeyConstraintErrorMessage. Every other exception is
             ' reported with the raw message and the class name.
             If TypeOf ex Is SqlException Then
                 Dim myEx As SqlException = CType(ex, SqlException)
-                If myEx.ErrorCode = -2146232060 Then
+                If myEx.Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

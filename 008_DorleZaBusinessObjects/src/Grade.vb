@@ -920,6 +920,7 @@ Public Class Grade
                         Dim existingObjectIdValue As Integer = CInt(unCheckedValues(i))
 
                         .ClearFilterParameters()
+                        .Id("=") = existingObjectIdValue
                         If RecordExists(filterArgs) = True Then
                             EnforceDelete = True
                             oMR = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -1142,7 +1143,7 @@ Public Class Grade
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, oMR.ErrorMessage) = True Then
                     If broadCastEvents = True Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     oMR.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
@@ -1213,7 +1214,7 @@ Public Class Grade
                     ' A SqlException with this error code gets its message from the
                     ' foreign-key message builder. Every other exception gets a generic
                     ' message carrying the exception text.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Dim oMRR = New Torvovia.Core.MethodResult("Error Deleting 'Grade' Record: " + ex.Message, ex)

@@ -944,6 +944,7 @@ Public Class Grader : Inherits BaseBusinessClass
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim unSelectedId As Integer = CType(unCheckedValues(i), Integer)
                 .ClearFilterParameters()
+                .Id = unSelectedId
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim res As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -1200,7 +1201,7 @@ Public Class Grader : Inherits BaseBusinessClass
                 Dim res As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, res.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     res.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -1262,10 +1263,10 @@ Public Class Grader : Inherits BaseBusinessClass
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
         Catch ex As Exception
-            ' A SqlException with this ErrorCode gets a message from
+            ' A SqlException with this Number gets a message from
             ' CoreApplication.CreateForeignKeyConstraintErrorMessage. Any other exception is
             ' reported with its raw message.
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Grader' Record: " & ex.Message, ex)

@@ -455,6 +455,7 @@ Public Overrides Function SaveCheckedListData(datObject As Torvovia.Interfaces.I
 						For n As Integer = 0 To unCheckedValues.Length - 1
 							iId = unCheckedValues(n)
 							.ClearFilterParameters()
+							.Id = iId
 							If RecordExists(fa) Then
 								' EnforceDelete stays True on this object after the loop, so
 								' later deletes through it are also enforced.
@@ -612,7 +613,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, broadCastEvents As
 		Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.Local, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.Remote
 			Dim mr As New Torvovia.Core.MethodResult
 			If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
-				If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, ID)
+				If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, value)
 				mr.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
 			Else
 				mr.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Failed
@@ -651,7 +652,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, broadCastEvents As
 				' constraint message. All other failures get the generic text below.
 				If TypeOf (ex) Is Data.SqlClient.SqlException Then
 					Dim sqlex As Data.SqlClient.SqlException = ex
-					If sqlex.ErrorCode = -2146232060 Then
+					If sqlex.Number = 547 Then
 						Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					End If
 				End If

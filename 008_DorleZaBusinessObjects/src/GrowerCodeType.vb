@@ -685,6 +685,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
      For idx = 0 To (unCheckedValues.Length - 1)
        Dim unCheckedId As Integer = CType(unCheckedValues(idx), Integer)
        .ClearFilterParameters()
+       .Id("=") = unCheckedId
        If Me.RecordExists(filterArgs) Then
          ' Record exists.
          ' Delete it.
@@ -900,7 +901,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                                                     EnforceDelete, _
                                                     result.ErrorMessage) Then
          If broadCastEvents Then
-           Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+           Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
          End If
          result.Result = IMethodResult.MethodResultStatus.Successful
        Else
@@ -982,9 +983,9 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
      Return New MethodResult(eStatus:=IMethodResult.MethodResultStatus.Successful)
 
    Catch ex As Exception
-     ' A SqlException with this ErrorCode is reported through the foreign-key message helper. Any
+     ' A SqlException with this Number is reported through the foreign-key message helper. Any
      ' other failure keeps the raw exception message.
-     If (TypeOf ex Is System.Data.SqlClient.SqlException) AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+     If (TypeOf ex Is System.Data.SqlClient.SqlException) AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
        Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
      Else
        Return New MethodResult("Error Deleting 'Grower Code Type' Record: " & ex.Message, ex)

@@ -760,6 +760,7 @@ Public Class GrowerPayment
                     For Index = 0 To unCheckedValues.Length - 1
                         Dim selectedId As Integer = CInt(unCheckedValues(Index))
                         .ClearFilterParameters()
+                        .Id("=") = selectedId
 
                         If Me.RecordExists(FilterArgs) Then
                             ' Do Remove
@@ -1007,7 +1008,7 @@ Public Class GrowerPayment
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, tempMethodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     tempMethodResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -1066,7 +1067,7 @@ Public Class GrowerPayment
                     ' A SqlException with this error code is reported using the message built
                     ' by CreateForeignKeyConstraintErrorMessage. Any other exception returns
                     ' its raw message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Grower Payment' Record: " & ex.Message, ex)

@@ -903,6 +903,7 @@ Public Class GrowerPaymentDeductionLine
 					For idx As Integer = 0 To unCheckedValues.Length - 1
 						Dim uncheckedId As Integer = unCheckedValues(idx)
 						.ClearFilterParameters()
+						.Id = uncheckedId
 						If RecordExists(filterArgs) Then
 							EnforceDelete = True
 							Dim mResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -1062,7 +1063,7 @@ Public Class GrowerPaymentDeductionLine
 				Dim methodResult As IMethodResult = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
 					If broadCastEvents Then
-						Broadcast(IObjectEvents.zalbeRexAction.rDelete, ID)
+						Broadcast(IObjectEvents.zalbeRexAction.rDelete, value)
 					End If
 
 					methodResult.Result = IMethodResult.MethodResultStatus.Success

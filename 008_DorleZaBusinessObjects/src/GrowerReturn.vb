@@ -563,6 +563,7 @@ Imports Torvovia.Core
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         myValue = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = myValue
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim result As Torvovia.Interfaces.IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -697,7 +698,7 @@ Imports Torvovia.Core
                 Dim errMsg As New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, errMsg.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     errMsg.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK
                 Else
@@ -738,9 +739,9 @@ Imports Torvovia.Core
                         Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is turned into the framework's
+                    ' A SqlException with this Number is turned into the framework's
                     ' foreign-key message. Every other error gets the generic delete message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New Torvovia.Core.MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New Torvovia.Core.MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

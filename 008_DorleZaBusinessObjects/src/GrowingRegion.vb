@@ -472,6 +472,7 @@ Imports System.Data.SqlClient
                         For i = 0 To unCheckedValues.Length - 1
                             Dim spuId As Integer = CInt(unCheckedValues(i))
                             .ClearFilterParameters()
+                            .Id("=") = spuId
                             If RecordExists(filterArgs) Then
                                 ' EnforceDelete is left True on this instance after the loop, so
                                 ' later deletes through it skip the already-deleted shortcut.
@@ -648,7 +649,7 @@ Imports System.Data.SqlClient
                 Case ISystemArguments.ClientTypeIndex.WebClient, ISystemArguments.ClientTypeIndex.Service
                     Dim interimResultMethod As New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, interimResultMethod.ErrorMessage) Then
-                        If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         interimResultMethod.Result = IMethodResult.MethodResultStatus.Success
                     Else
                         interimResultMethod.Result = IMethodResult.MethodResultStatus.Error
@@ -692,7 +693,7 @@ Imports System.Data.SqlClient
                         If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     Catch ex As Exception
-                        If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                         Return New MethodResult("Error Deleting '" & GrowingRegion.ClassNameToText & "' Record: " & ex.Message, ex)

@@ -703,6 +703,7 @@ Public Class HandlingUnit
                     For _iCount As Integer = 0 To unCheckedValues.Length - 1
                         Dim _unCheckedValue As Integer = unCheckedValues(_iCount)
                         .ClearFilterParameters()
+                        .Id = _unCheckedValue
                         If Me.RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             Dim result As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -932,7 +933,7 @@ Public Class HandlingUnit
             Case ISystemArguments.ClientTypeIndex.FreshPlatformApi, ISystemArguments.ClientTypeIndex.SaaSApi
                 _methodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, _methodResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     _methodResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     _methodResult.Result = IMethodResult.MethodResultStatus.ErrorOccurred
@@ -984,7 +985,7 @@ Public Class HandlingUnit
                 Catch sqlExcp As Exception
                     ' A SqlException with this error code gets the shared foreign-key message.
                     ' Every other exception gets the generic delete message.
-                    If TypeOf (sqlExcp) Is SqlClient.SqlException AndAlso DirectCast(sqlExcp, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (sqlExcp) Is SqlClient.SqlException AndAlso DirectCast(sqlExcp, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(sqlExcp.Message), sqlExcp)
                     End If
 

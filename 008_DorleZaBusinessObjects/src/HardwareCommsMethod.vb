@@ -591,6 +591,7 @@ Public Class HardwareCommsMethod
                     For recCount As Integer = 0 To unCheckedValues.Length - 1
                         Dim selectedKey As Integer = CInt(unCheckedValues(recCount))
                         .ClearFilterParameters()
+                        .Id = selectedKey
                         If Me.RecordExists(filterArgs) Then
 
                             Me.EnforceDelete = True
@@ -795,7 +796,7 @@ Public Class HardwareCommsMethod
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, convertResult.ErrorMessage) Then
 
-                    If broadCastEvents Then Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.DeleteAction, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.DeleteAction, value)
 
                     convertResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
@@ -845,10 +846,10 @@ Public Class HardwareCommsMethod
                     result = New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' Only a SqlException with this ErrorCode gets the foreign-key message. Any
+                    ' Only a SqlException with this Number gets the foreign-key message. Any
                     ' other exception falls through to the generic message.
                     If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

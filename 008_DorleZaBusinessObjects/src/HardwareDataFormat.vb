@@ -501,6 +501,7 @@ Public Class HardwareDataFormat
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim unCheckedKey As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id = unCheckedKey
                 If RecordExists(filterArgs) Then
                     Me.EnforceDelete = True
                     Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -653,7 +654,7 @@ Public Class HardwareDataFormat
                 With dbResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
                         If broadCastEvents Then
-                            Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                            Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         End If
 
                         .Result = IMethodResult.MethodResultStatus.Success
@@ -704,7 +705,7 @@ Public Class HardwareDataFormat
 
             ' A SqlException with this error code is turned into the foreign-key message. Any
             ' other exception gets the generic delete message.
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

@@ -651,6 +651,7 @@ UIHint("HiddenInput")>
       For i As Integer = 0 To unCheckedValues.Length - 1
         Dim primaryId As Integer = CInt(unCheckedValues(i))
         .ClearFilterParameters()
+        .Id = primaryId
         If RecordExists(args) Then
           EnforceDelete = True
           Dim mr As IMethodResult = Me.DeleteRecordsByFilterArguments(args, False, True)
@@ -815,7 +816,7 @@ UIHint("HiddenInput")>
       Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Windows_Service_Layer, ISystemArguments.ClientTypeIndex.Service_Mirror
         Dim returnMr As New MethodResult()
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, returnMr.ErrorMessage) Then
-          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           returnMr.Result = IMethodResult.MethodResultStatus.Success
         Else
           returnMr.Result = IMethodResult.MethodResultStatus.CouldNotSaveRecord
@@ -863,7 +864,7 @@ UIHint("HiddenInput")>
       Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
     Catch dbEx As System.Data.SqlClient.SqlException
-      If dbEx.ErrorCode = -2146232060 Then
+      If dbEx.Number = 547 Then
         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(dbEx.Message), dbEx)
       Else
         Return New MethodResult("Error Deleting 'Harvest Event' Record: " & dbEx.Message, dbEx)

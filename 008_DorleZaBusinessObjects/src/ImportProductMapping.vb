@@ -556,6 +556,7 @@ Public Class ImportProductMapping
                         Dim ImportProductMappingId As Integer = CInt(unCheckedValues(i))
                         'If the record exists then delete it.
                         .ClearFilterParameters()
+                        .Id() = ImportProductMappingId
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -746,7 +747,7 @@ Public Class ImportProductMapping
                     Dim dataProviderResult As IMethodResult = New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, dataProviderResult.ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                         End If
                         dataProviderResult.Result = IMethodResult.MethodResultStatus.Complete
                     Else
@@ -803,9 +804,9 @@ Public Class ImportProductMapping
                         result = New MethodResult(IMethodResult.MethodResultStatus.Complete)
                     Catch ex As Exception
                         Dim e As SqlClient.SqlException = TryCast(ex, SqlClient.SqlException)
-                        ' SqlExceptions with this ErrorCode get the foreign key constraint
+                        ' SqlExceptions with this Number get the foreign key constraint
                         ' message. All other exceptions get the general delete message.
-                        If e IsNot Nothing AndAlso e.ErrorCode = -2146232060 Then
+                        If e IsNot Nothing AndAlso e.Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                         result = New MethodResult("Error Deleting 'Import Product Mapping' Record: " & ex.Message, ex)

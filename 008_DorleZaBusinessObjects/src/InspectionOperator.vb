@@ -669,7 +669,7 @@ Public Class InspectionOperator
                 ' DalvaVanProvider. EnforceDelete is forwarded so that provider can apply the
                 ' same rule.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     result.Result = IMethodResult.MethodResultStatus.[Error]
@@ -716,7 +716,7 @@ Public Class InspectionOperator
                 Catch ex As Exception
                     'Trap Foreign Key Constraint Errors and display a standard Delete Constraint Error message
                     'Else display the actual SqlException
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Inspection Operator' Record: " & ex.Message, ex)

@@ -466,6 +466,7 @@ Public Class InstoreProductPackedSummary
                     Dim valueKey As Integer = unCheckedValues(i)
                     With filterArgs
                         .ClearFilterParameters()
+                        .Id = valueKey
 
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays True after this loop, so later DeleteRecord
@@ -609,7 +610,7 @@ Public Class InstoreProductPackedSummary
                 tempMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, tempMethodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     tempMethodResult.Result = IMethodResult.MethodResultStatus.Succeed
                 Else
@@ -655,7 +656,7 @@ Public Class InstoreProductPackedSummary
                 Catch ex As Exception
                     ' SqlExceptions with this error code get the foreign-key constraint message.
                     ' Any other exception falls through to the generic text.
-                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Instore Product Packed Summary' Record: " & ex.Message, ex)

@@ -587,7 +587,7 @@ Public Class IntendedRunType
             Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WebClient, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WebClientDemo
                 methodResult = New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, Torvovia.Interfaces.IDataObject), value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful
                 Else
                     methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.SystemError
@@ -603,12 +603,12 @@ Public Class IntendedRunType
                     ' A DeletedDate earlier than the server's current date is treated as already
                     ' deleted and returns Successful without deleting again. EnforceDelete skips
                     ' this shortcut.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
-                        'record has already been deleted
-                        Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful)
-                    ElseIf methodResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then
+                    If methodResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then
                         'open record failed
                         Return methodResult
+                    ElseIf DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                        'record has already been deleted
+                        Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful)
                     End If
                     'ensures DeleteRecordOK permits deletion 
                     methodResult = DeleteRecordOK(value, True)
@@ -638,10 +638,10 @@ Public Class IntendedRunType
                     Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful)
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is reported through
+                    ' A SqlException with this Number is reported through
                     ' CreateForeignKeyConstraintErrorMessage. Every other exception gets a generic
                     ' delete message.
-                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         methodResult = New Torvovia.Core.MethodResult("Error Deleting 'Intended Run Type' Record: " & ex.Message, ex)

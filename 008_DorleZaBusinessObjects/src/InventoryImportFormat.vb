@@ -777,6 +777,7 @@ Public Class InventoryImportFormat
                     For ctr As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CInt(unCheckedValues(ctr))
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete is left True on this instance after the loop, so later
                             ' calls to DeleteRecord skip the already-deleted shortcut.
@@ -934,7 +935,7 @@ Public Class InventoryImportFormat
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.DeleteAction, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.DeleteAction, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -998,10 +999,10 @@ Public Class InventoryImportFormat
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' SqlExceptions with this error code are reported through CoreApplication's
+                    ' SqlExceptions with this error number are reported through CoreApplication's
                     ' foreign-key message. Every other exception gets the generic text with
                     ' ex.Message appended.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = &H80131904 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Inventory Import Format' Record: " & ex.Message, ex)

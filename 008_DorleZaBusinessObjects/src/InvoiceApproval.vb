@@ -501,6 +501,7 @@ Public Class InvoiceApproval
 						Dim itemId As Integer = CInt(unCheckedValues(i))
 
 						.ClearFilterParameters()
+						.Id = itemId
 						If Me.RecordExists(filters) Then
 							' EnforceDelete stays True on this object after the call returns.
 							Me.EnforceDelete = True
@@ -651,7 +652,7 @@ Public Class InvoiceApproval
 			Case ISystemArguments.ClientTypeIndex.FreshWeb, ISystemArguments.ClientTypeIndex.FreshWin
 				Dim result As New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
-					If broadCastEvents Then Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.ActionDelete, Me.ID)
+					If broadCastEvents Then Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.ActionDelete, value)
 					result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
 				Else
 					result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.ServerError
@@ -694,10 +695,10 @@ Public Class InvoiceApproval
 					Return New MethodResult(MethodResultStatus.Success)
 
 				Catch ex As Exception
-					' Only SqlExceptions with this ErrorCode get the foreign-key wording.
+					' Only SqlExceptions with this Number get the foreign-key wording.
 					' Every other failure uses the generic message.
 					If TypeOf (ex) Is SqlClient.SqlException Then
-						If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+						If CType(ex, SqlClient.SqlException).Number = 547 Then
 							Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 						End If
 					End If

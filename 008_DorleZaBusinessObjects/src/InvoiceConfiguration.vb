@@ -756,6 +756,7 @@ Public Class InvoiceConfiguration
             For li As Integer = 0 To unCheckedValues.Length - 1
                 Dim val As Integer = unCheckedValues(li)
                 .ClearFilterParameters()
+                .Id = val
                 If Me.RecordExists(filterargs) Then
                     Me.EnforceDelete = True
                     'Delete Here
@@ -944,7 +945,7 @@ Public Class InvoiceConfiguration
                      ISystemArguments.ClientTypeIndex.ClientServerTimebased
                     Dim msgResult As New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, msgResult.ErrorMessage) Then
-                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID())
+                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         msgResult.Result = IMethodResult.MethodResultStatus.Success
                     Else
                         msgResult.Result = IMethodResult.MethodResultStatus.RecordSaveError
@@ -988,12 +989,12 @@ Public Class InvoiceConfiguration
                         End With
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     Catch ex As Exception
-                        ' SqlExceptions carrying this ErrorCode get their message reworded by
+                        ' SqlExceptions carrying this Number get their message reworded by
                         ' CreateForeignKeyConstraintErrorMessage, and any other failure gets
                         ' the generic message below. Either way the exception is returned
                         ' inside the result, not thrown.
                         If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso _
-                        CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                         Return New MethodResult("Error Deleting 'Invoice Configuration' Record: " & ex.Message, ex)

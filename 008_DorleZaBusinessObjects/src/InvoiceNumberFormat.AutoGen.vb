@@ -539,6 +539,7 @@ Partial Public Class InvoiceNumberFormat
                     For i = 0 To unCheckedValues.Length - 1
                         Dim uncheckedValue As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = uncheckedValue
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim DeleteRecordByFilterArgumentsResult As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -733,7 +734,7 @@ Partial Public Class InvoiceNumberFormat
                 Dim lMethodResultValue As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, lMethodResultValue.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     lMethodResultValue.Result = IMethodResult.MethodResultStatus.OK
                 Else
@@ -802,7 +803,7 @@ Partial Public Class InvoiceNumberFormat
                 Catch exSql As Exception
 
                     If TypeOf exSql Is SqlException Then
-                        If CType(exSql, SqlException).ErrorCode() = &H80131904 Then
+                        If CType(exSql, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(exSql.Message), exSql)
                         End If
                     End If

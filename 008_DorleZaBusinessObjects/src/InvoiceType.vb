@@ -718,6 +718,7 @@ Public Class InvoiceType
                         cv = CType(unCheckedValues(idx), Integer)
 
                         .ClearFilterParameters()
+                        .Id = cv
 
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
@@ -937,7 +938,7 @@ Public Class InvoiceType
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings,
                     EnforceDelete, methodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     methodResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -1009,7 +1010,7 @@ Public Class InvoiceType
 
                     If TypeOf (ex) Is System.Data.SqlClient.SqlException Then
 
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = &H80131904 Then
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
 

@@ -533,6 +533,7 @@ Public Class InwardReceiptCharacteristic
                     For iRowCount = 0 To unCheckedValues.Length - 1
                         Dim iValue As Integer = CType(unCheckedValues(iRowCount), Integer)
                         .ClearFilterParameters()
+                        .Id = iValue
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             Dim deleteResult As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -675,7 +676,7 @@ Public Class InwardReceiptCharacteristic
                 Case ISystemArguments.ClientTypeIndex.Local, ISystemArguments.ClientTypeIndex.ExternalApply
                     Dim result As IMethodResult = New MethodResult
                     If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
-                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         result.Result = IMethodResult.MethodResultStatus.True
                     Else
                         result.Result = IMethodResult.MethodResultStatus.False
@@ -729,10 +730,10 @@ Public Class InwardReceiptCharacteristic
                             End If
                         End If
                     Catch ex As Exception
-                        ' SqlExceptions with this ErrorCode get their message rebuilt by
+                        ' SqlExceptions with this Number get their message rebuilt by
                         ' CreateForeignKeyConstraintErrorMessage. Any other failure is wrapped
                         ' with its raw message.
-                        If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         Else
                             Return New MethodResult("Error Deleting 'Inward Receipt Characteristic' Record: " & ex.Message, ex)

@@ -583,6 +583,7 @@ Imports System.ComponentModel.DataAnnotations
           For J = 0 To unCheckedValues.Length - 1 Step 1
             Dim iValue As Integer = unCheckedValues(J)
             .ClearFilterParameters()
+            .Id = iValue
             If RecordExists(tmpFilterArgs) Then
               EnforceDelete = True
               mr = DeleteRecordsByFilterArguments(tmpFilterArgs, False, True)
@@ -739,7 +740,7 @@ Imports System.ComponentModel.DataAnnotations
       Case ISystemArguments.ClientTypeIndex.rsWindowsClient, ISystemArguments.ClientTypeIndex.rsWebClient
         Dim mr As New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           mr.Result = IMethodResult.MethodResultStatus.Success
         Else
           mr.Result = IMethodResult.MethodResultStatus.SaveFailed
@@ -775,7 +776,7 @@ Imports System.ComponentModel.DataAnnotations
 
         Catch ex As Exception
           If TypeOf ex Is SqlException Then
-            If CType(ex, SqlException).ErrorCode = &H80131904 Then
+            If CType(ex, SqlException).Number = 547 Then
               Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
           End If

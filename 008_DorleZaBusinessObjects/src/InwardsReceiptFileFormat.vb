@@ -454,6 +454,7 @@ Public Class InwardsReceiptFileFormat
             For iIndex As Integer = 0 To unCheckedValues.Length - 1
                 iChildId = CInt(unCheckedValues(iIndex))
                 .ClearFilterParameters()
+                .Id = iChildId
                 If RecordExists(filterArgs) Then
                     ' EnforceDelete is set on this instance and is not reset afterwards, so
                     ' later DeleteRecord calls on the same object also skip the
@@ -602,7 +603,7 @@ Public Class InwardsReceiptFileFormat
                 localMethodResult = New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, localMethodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
 
                     localMethodResult.Result = IMethodResult.MethodResultStatus.OK
@@ -657,7 +658,7 @@ Public Class InwardsReceiptFileFormat
             Return New MethodResult(IMethodResult.MethodResultStatus.OK)
         Catch ex As Exception
             If TypeOf (ex) Is System.Data.SqlClient.SqlException Then
-                If DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

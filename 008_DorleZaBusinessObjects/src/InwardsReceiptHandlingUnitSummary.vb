@@ -587,7 +587,7 @@ Public Class InwardsReceiptHandlingUnitSummary
             Case ISystemArguments.ClientTypeIndex.CAB, ISystemArguments.ClientTypeIndex.WCF
                 Dim result As New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                     result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK
                 Else
                     result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.EventError
@@ -633,7 +633,7 @@ Public Class InwardsReceiptHandlingUnitSummary
                     End With
                 Catch ex As Exception
                     If TypeOf (ex) Is SqlClient.SqlException Then
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -649,6 +649,7 @@ Public Class InwardsReceiptPack
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim check As Integer = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id = check
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             Dim saveResult As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -790,7 +791,7 @@ Public Class InwardsReceiptPack
                 Dim AppServerResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, AppServerResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.SOFT_DELETE, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.SOFT_DELETE, value)
                     End If
                     AppServerResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -845,7 +846,7 @@ Public Class InwardsReceiptPack
 
                 Catch ex As Exception
                     If TypeOf (ex) Is System.Data.SqlClient.SqlException Then
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

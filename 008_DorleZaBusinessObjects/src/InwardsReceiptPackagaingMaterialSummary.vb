@@ -678,7 +678,7 @@ Public Class InwardsReceiptPackagaingMaterialSummary
                 ret = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage)
 
                 If ret = True Then
-                    If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     result.Result = IMethodResult.MethodResultStatus.OK
                 Else
                     result.Result = IMethodResult.MethodResultStatus.[Error]
@@ -734,7 +734,7 @@ Public Class InwardsReceiptPackagaingMaterialSummary
 
         Catch ex As Exception
             If TypeOf (ex) Is SqlException Then
-                If CType(ex, SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -727,6 +727,7 @@ Imports System.ComponentModel.DataAnnotations
         For i = 0 To unCheckedValues.Length - 1
             value = CInt(unCheckedValues(i))
             args.ClearFilterParameters()
+            args.Id = value
 
             'Check if there is a record to delete
             If Me.RecordExists(args) Then
@@ -909,7 +910,7 @@ Imports System.ComponentModel.DataAnnotations
                 Dim success As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, methodResult.ErrorMessage)
                 If success Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     methodResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -971,7 +972,7 @@ Imports System.ComponentModel.DataAnnotations
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
         Catch ex As Exception
-            If TypeOf ex Is SqlException AndAlso (CType(ex, SqlException).ErrorCode = -2146232060) Then
+            If TypeOf ex Is SqlException AndAlso (CType(ex, SqlException).Number = 547) Then
                 'Trying to delete a parent record a record that has record in a child table which forbids a delete
                 'The delete is attempted to trap this exception
 

@@ -510,6 +510,7 @@ RadPropertyKey(InwardsReceiptPalletSummary.TABLE_NAME, "PalletTypeId"),
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         value = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id("=") = value
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim mrDel As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -642,10 +643,10 @@ RadPropertyKey(InwardsReceiptPalletSummary.TABLE_NAME, "PalletTypeId"),
             Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.WebService
                 Dim myMthResult As New MethodResult
                 With mSysArgs.DalvaVanProvider
-                    ' For remote clients EnforceDelete is passed through to the provider, and ID
-                    ' is broadcast only on success.
+                    ' For remote clients EnforceDelete is passed through to the provider, and the
+                    ' value is broadcast only on success.
                     If .DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myMthResult.ErrorMessage) Then
-                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         myMthResult.Result = IMethodResult.MethodResultStatus.Success
                     Else
                         myMthResult.Result = IMethodResult.MethodResultStatus.Error
@@ -694,11 +695,11 @@ RadPropertyKey(InwardsReceiptPalletSummary.TABLE_NAME, "PalletTypeId"),
 
 
                 Catch ex As Exception
-                    ' Only this ErrorCode is turned into the foreign-key constraint message. Every
+                    ' Only this Number is turned into the foreign-key constraint message. Every
                     ' other failure gets the generic message with the exception text.
                     If TypeOf (ex) Is SqlClient.SqlException Then
 
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -538,6 +538,7 @@ Public Class InwardsReceiptStatus
           For i As Integer = 0 To unCheckedValues.Length - 1  'Remove this record as it is now unchecked
             Dim removePrimaryKeyValue As Integer = CType(unCheckedValues(i), Integer)
             .ClearFilterParameters()
+            .Id = removePrimaryKeyValue
             If Me.RecordExists(filterArgs) Then
               EnforceDelete = True
               Dim methodResult As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -688,7 +689,7 @@ Public Class InwardsReceiptStatus
         Dim methodResult As IMethodResult = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
           If broadCastEvents Then
-						Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+						Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           End If
           methodResult.Result = IMethodResult.MethodResultStatus.Success
         Else
@@ -703,10 +704,10 @@ Public Class InwardsReceiptStatus
           ' A record whose DeletedDate is before the server date counts as already deleted. It
           ' returns Success without touching the database unless EnforceDelete is set.
           methodResult = OpenRecord(value)
-          If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
-            Return New MethodResult(IMethodResult.MethodResultStatus.Success)
-          ElseIf methodResult.Result <> IMethodResult.MethodResultStatus.Success Then
+          If methodResult.Result <> IMethodResult.MethodResultStatus.Success Then
             Return methodResult
+          ElseIf Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+            Return New MethodResult(IMethodResult.MethodResultStatus.Success)
           End If
 
           ' ignoreWarnings is passed as True here, so warnings never stop this delete. Only an
@@ -740,10 +741,10 @@ Public Class InwardsReceiptStatus
           Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
-          ' Only a SqlException with this ErrorCode gets the foreign-key message. Every other
+          ' Only a SqlException with this Number gets the foreign-key message. Every other
           ' exception falls through to the generic message.
           If TypeOf (ex) Is SqlException Then
-            If DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+            If DirectCast(ex, SqlException).Number = 547 Then
               Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
           End If

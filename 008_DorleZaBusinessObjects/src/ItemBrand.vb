@@ -617,6 +617,7 @@ Public Class ItemBrand
 					For i As Integer = 0 To unCheckedValues.Length - 1
 						Dim val As Integer = CInt(unCheckedValues(i))
 						.ClearFilterParameters()
+						.Id = val
 						If Me.RecordExists(filterArgs) Then
 							Me.EnforceDelete = True
 							Dim deleteResult As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -795,7 +796,7 @@ Public Class ItemBrand
 			Case ISystemArguments.ClientTypeIndex.ClientServer, ISystemArguments.ClientTypeIndex.MultiUser
 				Dim myMethodResult As IMethodResult = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, myMethodResult.ErrorMessage) Then
-					If broadCastEvents Then Broadcast(zalbeRexAction.Delete, Me.ID)
+					If broadCastEvents Then Broadcast(zalbeRexAction.Delete, value)
 					myMethodResult.Result = MethodResultStatus.Successful
 				Else
 					myMethodResult.Result = MethodResultStatus.Unknown
@@ -840,10 +841,10 @@ Public Class ItemBrand
 
 
 				Catch ex As Exception
-					' A SqlException with this ErrorCode is routed through
+					' A SqlException with this Number is routed through
 					' CreateForeignKeyConstraintErrorMessage. Any other exception gets the
 					' generic delete message.
-					If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+					If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
 						myMethodResult = New MethodResult(CType(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), String), ex)
 
 					Else

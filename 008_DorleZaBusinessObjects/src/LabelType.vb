@@ -863,7 +863,7 @@ Public Class LabelType
 
          Dim result As New MethodResult
          If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) = True Then
-           If broadCastEvents = True Then Me.Broadcast(IObjectEvents.zalbeRexAction.delete, Me.ID)
+           If broadCastEvents = True Then Me.Broadcast(IObjectEvents.zalbeRexAction.delete, value)
            result.Result = IMethodResult.MethodResultStatus.OK
          Else
            result.Result = IMethodResult.MethodResultStatus.SystemError
@@ -926,7 +926,7 @@ Public Class LabelType
            If TypeOf ex Is Global.System.Data.SqlClient.SqlException Then
              ' Only this SqlException error code is reported through the foreign-key message.
              ' Every other exception gets the generic delete message.
-             If CType(ex, Global.System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+             If CType(ex, Global.System.Data.SqlClient.SqlException).Number = 547 Then
                Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
              End If
            End If

@@ -726,6 +726,7 @@ Imports Torvovia.Interfaces
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim getId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = getId
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
 
@@ -962,7 +963,7 @@ Imports Torvovia.Interfaces
                 Dim retState As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, retState.ErrorMessage) = True Then
                     If broadCastEvents Then
-                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     retState.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
@@ -1026,7 +1027,7 @@ Imports Torvovia.Interfaces
                 Catch ex As Exception
                     If TypeOf ex Is SqlClient.SqlException Then
 
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             ' A foreign key constraint error.
                             retStatus = New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                             ' Exit Try skips the generic message below, so the foreign-key message

@@ -660,6 +660,7 @@ Public Class LabourRole
                     For i = 0 To unCheckedValues.Length - 1
                         mCheckedValue = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = mCheckedValue
                         If RecordExists(mFields) Then
                             Me.EnforceDelete = True
                             Dim mtdResult As IMethodResult = DeleteRecordsByFilterArguments(mFields, False, True)
@@ -833,7 +834,7 @@ Public Class LabourRole
                 'Let the web service do all the work.
                 mtdResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mtdResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     mtdResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     mtdResult.Result = IMethodResult.MethodResultStatus.OperationFailed
@@ -873,7 +874,7 @@ Public Class LabourRole
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
                 Catch myException As Exception
-                    If TypeOf myException Is SqlClient.SqlException AndAlso CType(myException, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf myException Is SqlClient.SqlException AndAlso CType(myException, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(myException.Message), myException)
                     End If
                     Return New MethodResult("Error Deleting 'Labour Role' Record: " & myException.Message, myException)

@@ -575,6 +575,7 @@ Public Class LabourRoleOffset
                 For index As Integer = 0 To unCheckedValues.Length - 1
                     labourRoleOffsetId = CInt(unCheckedValues(index))
                     .ClearFilterParameters()
+                    .Id("=") = labourRoleOffsetId
 
                     If Me.RecordExists(filterArgs) Then
                         Me.EnforceDelete = True 'No need to check Dependancies as Must be OK - Its in a UNION table - Only parents have Deps
@@ -743,7 +744,7 @@ Public Class LabourRoleOffset
                 mSysArgs.ClientType = Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WinClient Then
             deleteResult = New Torvovia.Core.MethodResult
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, deleteResult.ErrorMessage) Then
-                If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, ID)
+                If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                 deleteResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
             Else
                 deleteResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Failed
@@ -806,7 +807,7 @@ Public Class LabourRoleOffset
         Catch ex As Exception
             ' Only SqlExceptions with this error code are worded as a foreign-key conflict. Every
             ' other failure gets the generic prefix plus the exception's message.
-            If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                 Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New Torvovia.Core.MethodResult("Error Deleting 'Labour Role Offset' Record: " & ex.Message, ex)

@@ -559,6 +559,7 @@ Public Class LabourTemplate
           For i = 0 To unCheckedValues.Length - 1
             Dim iValue As Integer = unCheckedValues(i)
             .ClearFilterParameters()
+            .Id("=") = iValue
 
             If RecordExists(arg) Then
               EnforceDelete = True
@@ -718,7 +719,7 @@ Public Class LabourTemplate
       Case ISystemArguments.ClientTypeIndex.SOAThinClient, ISystemArguments.ClientTypeIndex.SOAAdmin
         Dim result As New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           result.Result = IMethodResult.MethodResultStatus.Passed
         Else
           result.Result = IMethodResult.MethodResultStatus.ServerError
@@ -756,7 +757,7 @@ Public Class LabourTemplate
           Return New MethodResult(IMethodResult.MethodResultStatus.Passed)
 
         Catch ex As Exception
-          If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+          If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           Else
             Return New MethodResult("Error Deleting 'Labour Template' Record: " & ex.Message, ex)

@@ -652,6 +652,7 @@ Public Class LabourTemplateRole
 			For i = 0 To unCheckedValues.Length - 1
 				Dim checkedValue As Integer = CInt(unCheckedValues(i))
 				.ClearFilterParameters()
+				.Id = checkedValue
 				If Me.RecordExists(filterArgs) Then
 					EnforceDelete = True
 					Dim retMessage = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -878,7 +879,7 @@ Public Class LabourTemplateRole
 				' EnforceDelete is passed through, so the provider receives the same enforce
 				' setting as the SQL path.
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, retMsg.ErrorMessage) Then
-					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 					retMsg.Result = IMethodResult.MethodResultStatus.Success
 				Else
 					retMsg.Result = IMethodResult.MethodResultStatus.DatabaseCoreException
@@ -928,7 +929,7 @@ Public Class LabourTemplateRole
 
 
 		Catch ex As Exception
-			If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+			If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
 
 				Return (New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex))
 			Else

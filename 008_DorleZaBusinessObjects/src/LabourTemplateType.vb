@@ -402,6 +402,7 @@ Public Class LabourTemplateType
             ' Delete if required
             Dim thisId As Integer = CInt(unCheckedValues(intRow))
             .ClearFilterParameters()
+            .Id("=") = thisId
             If RecordExists(filterArgs) Then
               ' Record exists and should not so delete it by force
               EnforceDelete = True
@@ -543,7 +544,7 @@ Public Class LabourTemplateType
                 Dim returnResult As New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, returnResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.recordDelete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.recordDelete, value)
                     End If
                     returnResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -595,10 +596,10 @@ Public Class LabourTemplateType
                     End If
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch exp As Exception
-                    ' Only a SqlException with this ErrorCode gets the foreign key message. Every
+                    ' Only a SqlException with this Number gets the foreign key message. Every
                     ' other failure gets the generic delete message.
                     If TypeOf exp Is SqlClient.SqlException AndAlso
-                    CType(exp, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    CType(exp, SqlClient.SqlException).Number = 547 Then
                         Return New Torvovia.Core.MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(exp.Message), exp)
                     Else
                         Return New MethodResult("Error Deleting 'Labour Template Type' Record: " & exp.Message, exp)

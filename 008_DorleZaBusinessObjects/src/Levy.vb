@@ -486,6 +486,7 @@ Public Class Levy
                         Dim optionId As Integer = CInt(unCheckedValues(i))
 
                         .ClearFilterParameters()
+                        .Id("=") = optionId
 
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
@@ -677,7 +678,7 @@ Public Class Levy
             Case ISystemArguments.ClientTypeIndex.WCFButOperateLocally, ISystemArguments.ClientTypeIndex.WCFClient
                 ObjMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, ObjMethodResult.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.DeleteRecord, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     ObjMethodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful
                 Else
                     ObjMethodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.RemoteMessageEntryAlreadyFormatted
@@ -732,7 +733,7 @@ Public Class Levy
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
                 Catch x As Exception
-                    If TypeOf x Is SqlClient.SqlException AndAlso CType(x, SqlClient.SqlException).ErrorCode = -2146232060 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(x.Message), x)
+                    If TypeOf x Is SqlClient.SqlException AndAlso CType(x, SqlClient.SqlException).Number = 547 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(x.Message), x)
                     Return New MethodResult("Error Deleting 'Levy' Record: " & x.Message, x)
                 End Try
         End Select

@@ -527,6 +527,7 @@ System.ComponentModel.DataAnnotations.UIHint("HiddenInput")>
 						Dim iValue As Integer = CInt(unCheckedValues(iLoop))
 						' Member of role -> not member of role
 						.ClearFilterParameters()
+						.Id = iValue
 						If Me.RecordExists(filterArgs) Then
 							Me.EnforceDelete = True
 							res = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -678,7 +679,7 @@ System.ComponentModel.DataAnnotations.UIHint("HiddenInput")>
 					rval.Result = IMethodResult.MethodResultStatus.DBError
 				Else
 					If broadCastEvents Then
-						Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+						Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 					End If
 					rval.Result = IMethodResult.MethodResultStatus.Success
 				End If
@@ -733,7 +734,7 @@ System.ComponentModel.DataAnnotations.UIHint("HiddenInput")>
 					Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 				Catch ex As Exception
 					' If this is a check constraint violation, then give the user a generic message
-					If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+					If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					End If
 					Return New MethodResult("Error Deleting 'Levy Produce' Record: " & ex.Message, ex)

@@ -466,6 +466,7 @@ Public Class LocationColumn
                         checkedValue = CType(unCheckedValues(i), Integer)
 
                         .ClearFilterParameters()
+                        .Id("=") = checkedValue
 
                         If RecordExists(filterArpdv) Then
 
@@ -659,7 +660,7 @@ Public Class LocationColumn
                 Dim returnWCFValue As Torvovia.Core.MethodResult = New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, returnWCFValue.ErrorMessage) Then
                     If broadCastEvents Then
-                        MyBase.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, Me.ID)       '22/02/2017: Moved from Class Level for efficiency.
+                        MyBase.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)       '22/02/2017: Moved from Class Level for efficiency.
                     End If
                     returnWCFValue.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
@@ -719,10 +720,10 @@ Public Class LocationColumn
                 Catch ex As Exception
                     'Check for a foreign key error and return a predefined message
                     If TypeOf (ex) Is System.Data.SqlClient.SqlException Then
-                        ' A SqlException with this ErrorCode gets the message built by
+                        ' A SqlException with this Number gets the message built by
                         ' CreateForeignKeyConstraintErrorMessage. Every other exception is
                         ' reported with the fixed prefix below.
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

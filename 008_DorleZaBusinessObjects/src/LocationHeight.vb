@@ -540,6 +540,7 @@ Partial Public Class LocationHeight
                 Dim selectedId As Integer = CInt(unCheckedValues(iRow))
 
                 .ClearFilterParameters()
+                .Id("=") = selectedId
                 If RecordExists(CType(filterArgs, IFilterArguments)) Then
                     EnforceDelete = True 'during search for child records, also delete Item records for those child objects
                     Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -750,7 +751,7 @@ Partial Public Class LocationHeight
                 Dim WCFResult As IMethodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, WCFResult.ErrorMessage) = True Then
                     If broadCastEvents = True Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     WCFResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -818,7 +819,7 @@ Partial Public Class LocationHeight
         Catch ex As Exception
             ' This SqlException error code is reported through the foreign-key message
             ' builder. All other exceptions get the general delete message.
-            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Location Height' Record: " & ex.Message, ex)

@@ -611,6 +611,7 @@ Partial Public Class LocationHeightRacking
                     For iChe = 0 To unCheckedValues.Length - 1
                         Dim iId As Integer = CInt(unCheckedValues(iChe))
                         .ClearFilterParameters()
+                        .Id = iId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays True on this instance after the method returns,
                             ' so it also applies to later deletes made through the same object.
@@ -787,7 +788,7 @@ Partial Public Class LocationHeightRacking
                 oResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, oResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     End If
                     oResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -858,10 +859,10 @@ Partial Public Class LocationHeightRacking
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' A SqlException carrying this ErrorCode gets its message rewritten by the
+                    ' A SqlException carrying this Number gets its message rewritten by the
                     ' foreign-key message builder. Every other exception gets the generic delete
                     ' message.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Location Height Racking' Record: " & ex.Message, ex)

@@ -275,6 +275,7 @@ Public Class LocationRoom
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim iUncheckedValue As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = iUncheckedValue
 
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
@@ -445,7 +446,7 @@ Public Class LocationRoom
             Case ISystemArguments.ClientTypeIndex.WEBCLIENT, ISystemArguments.ClientTypeIndex.WEBSERVICECLIENT
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) = True Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, value)
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     result.Result = IMethodResult.MethodResultStatus.FailedDueToSystemError
@@ -488,10 +489,10 @@ Public Class LocationRoom
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
                 Catch ex As System.Exception
-                    ' SqlExceptions with this ErrorCode get a foreign-key style message from
+                    ' SqlExceptions with this Number get a foreign-key style message from
                     ' CoreApplication. Any other exception gets the generic message.
                     If TypeOf ex Is SqlClient.SqlException Then
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)
                 End Try

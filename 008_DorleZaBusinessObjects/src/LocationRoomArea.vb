@@ -612,6 +612,7 @@ Public Class LocationRoomArea
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim iValue As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = iValue
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim mr As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -788,7 +789,7 @@ Public Class LocationRoomArea
                 Dim mr As New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, value)
                     End If
                     mr.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -846,10 +847,10 @@ Public Class LocationRoomArea
                     ' If the record cannot be deleted due to foreign key constraints
                     ' then return a suitable error message.
                     If TypeOf ex Is SqlClient.SqlException Then
-                        ' A SqlException with this ErrorCode is turned into the foreign-key
+                        ' A SqlException with this Number is turned into the foreign-key
                         ' constraint message. Every other exception gets the generic delete
                         ' message.
-                        If (CType(ex, SqlClient.SqlException).ErrorCode = -2146232060) Then
+                        If (CType(ex, SqlClient.SqlException).Number = 547) Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

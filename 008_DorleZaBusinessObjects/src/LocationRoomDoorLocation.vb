@@ -338,6 +338,7 @@ Public Class LocationRoomDoorLocation
 					For i = 0 To unCheckedValues.Length - 1
 						Dim childIdAsInteger As Integer = CInt(unCheckedValues(i))
 						.ClearFilterParameters()
+						.Id("=") = childIdAsInteger
 						If RecordExists(tempObject) Then
 							EnforceDelete = True
 							Dim result As IMethodResult = DeleteRecordsByFilterArguments(tempObject, False, True)
@@ -477,7 +478,7 @@ Public Class LocationRoomDoorLocation
 				Dim localResult As MethodResult = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, localResult.ErrorMessage) Then
 					If broadCastEvents Then
-						Broadcast(IObjectEvents.zalbeRexAction.DeletedRecord, Me.ID)
+						Broadcast(IObjectEvents.zalbeRexAction.DeletedRecord, value)
 					End If
 					localResult.Result = IMethodResult.MethodResultStatus.Success
 				Else
@@ -529,8 +530,7 @@ Public Class LocationRoomDoorLocation
 					RecordIsDeleted = True
 					DeleteRecordAudit()
 					If broadCastEvents Then
-						' The broadcast sends the requested value, while the remote branch above
-						' broadcasts Me.ID.
+						' The broadcast sends the requested value, as does the remote branch above.
 						Broadcast(IObjectEvents.zalbeRexAction.DeletedRecord, value)
 					End If
 					Return New MethodResult(IMethodResult.MethodResultStatus.Success)
@@ -538,7 +538,7 @@ Public Class LocationRoomDoorLocation
 					' A SqlException with this error code gets the message built by
 					' CreateForeignKeyConstraintErrorMessage; anything else gets the generic
 					' delete message.
-					If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+					If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
 						Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					Else
 						Return New MethodResult("Error Deleting 'Location Room Door Location' Record: " & ex.Message, ex)

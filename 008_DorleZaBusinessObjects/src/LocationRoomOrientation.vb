@@ -504,6 +504,7 @@ Partial Public Class LocationRoomOrientation
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim childId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = childId
                         If RecordExists(args) = True Then
                             EnforceDelete = True
                             Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)
@@ -665,7 +666,7 @@ Partial Public Class LocationRoomOrientation
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) = True Then
 
                     If broadCastEvents = True Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
 
                     result.Result = MethodResultStatus.Success
@@ -718,7 +719,7 @@ Partial Public Class LocationRoomOrientation
                     Return New MethodResult(MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting '" & Me.ClassNameAsWords & "' Record: " & ex.Message, ex)

@@ -632,6 +632,7 @@ Public Class LocationRoomRowCodePosition
                     For iCtr = 0 To unCheckedValues.Length - 1
                         Dim singleUncheckedID As Integer = CType(unCheckedValues(iCtr), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = singleUncheckedID
                         If RecordExists(DirectCast(fldArgs, IFilterArguments)) Then
                             EnforceDelete = True
                             meth = DeleteRecordsByFilterArguments(fldArgs, False, True)
@@ -822,7 +823,7 @@ Public Class LocationRoomRowCodePosition
                 ' EnforceDelete is passed through so the provider can apply the same
                 ' reactivate-or-delete rule.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, meth2.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteDataObject, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteDataObject, value)
                     meth2.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     meth2.Result = IMethodResult.MethodResultStatus.ErrorTryAgain
@@ -874,7 +875,7 @@ Public Class LocationRoomRowCodePosition
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
                     ' Trap Foreign Key Constraint and return special error message
-                    If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Location Room Row Code Position' Record: " & ex.Message, ex)

@@ -624,6 +624,7 @@ Public Class LocationRow
           For iLoop = 0 To unCheckedValues.Length - 1
             Dim childId As Integer = CType(unCheckedValues(iLoop), Integer)
             .ClearFilterParameters()
+            .Id("=") = childId
             If RecordExists(fa) Then
               EnforceDelete = True
               'Code Note: We only Hard Delete these as the view that uses the Deleted Field is
@@ -809,7 +810,7 @@ Public Class LocationRow
         Dim mr As Torvovia.Interfaces.IMethodResult = New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
           If broadCastEvents Then
-            Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.rsaOnDelete, ID)
+            Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.rsaOnDelete, value)
           End If
           mr.Result = IMethodResult.MethodResultStatus.Success
         Else
@@ -866,9 +867,9 @@ Public Class LocationRow
           Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
-          ' A SqlException with this ErrorCode gets the framework's foreign-key wording. Every
+          ' A SqlException with this Number gets the framework's foreign-key wording. Every
           ' other exception gets the generic delete message with the raw text.
-          If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           Else
             Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

@@ -599,6 +599,8 @@ Public Class LocationRowToLocationColumn
                     For LocationRowToLocationColumnId = 0 To unCheckedValues.Length - 1
                         Dim childId As Integer = CInt(unCheckedValues(LocationRowToLocationColumnId))
                         .ClearFilterParameters()
+                        .LocationRowId("=") = myParentId
+                        .LocationColumnId("=") = childId
                         If Me.RecordExists(myDbFilter) Then
                             Me.EnforceDelete = True
                             Dim deleteRes As IMethodResult = Me.DeleteRecordsByFilterArguments(myDbFilter, False, True)
@@ -757,7 +759,7 @@ Public Class LocationRowToLocationColumn
             Case ISystemArguments.ClientTypeIndex.SmartClient, ISystemArguments.ClientTypeIndex.WebServiceServer
                 Dim ret As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, ret.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                     ret.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     ret.Result = IMethodResult.MethodResultStatus.Failed
@@ -811,7 +813,7 @@ Public Class LocationRowToLocationColumn
                     ' A SqlException with this error code is turned into the foreign-key
                     ' message built by CoreApplication. Any other exception gets a generic
                     ' message that includes ex.Message.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Location Row To Location Column' Record: " & ex.Message, ex)

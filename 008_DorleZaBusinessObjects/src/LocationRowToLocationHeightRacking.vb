@@ -443,6 +443,8 @@ Imports Torvovia.Interfaces
                     For checkValuesIndex = 0 To unCheckedValues.Length - 1
                         chkId = unCheckedValues(checkValuesIndex)
                         .ClearFilterParameters()
+                        .LocationRowId = mainId
+                        .LocationHeightRackingId = chkId
                         If Not RecordExists(filter) Then
                             '
                             ' Record not already marked as deleted
@@ -615,7 +617,7 @@ Imports Torvovia.Interfaces
                     mr2.Result = IMethodResult.MethodResultStatus.ERRORINCLIENT
                 Else
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.DELETE, ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                     End If
                     mr2.Result = IMethodResult.MethodResultStatus.SUCCESS
                 End If
@@ -667,7 +669,7 @@ Imports Torvovia.Interfaces
         Catch ex As Exception
             ' A SqlException with this error code is reported through the foreign-key message
             ' builder. Every other failure gets the generic message with the exception text.
-            If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                 ' https://support.microsoft.com/en-us/kb/306269
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If

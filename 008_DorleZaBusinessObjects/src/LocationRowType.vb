@@ -426,6 +426,7 @@ Public Class LocationRowType
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim listValue As Integer = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id = listValue
                         If RecordExists(filterArgs) = True Then
                             EnforceDelete = True
                             Dim result As IMethodResult
@@ -561,7 +562,7 @@ Public Class LocationRowType
             Case ISystemArguments.ClientTypeIndex.Local, ISystemArguments.ClientTypeIndex.GenericServer
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) = True Then
-                    If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                    If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     result.Result = IMethodResult.MethodResultStatus.Completed
                 Else
                     result.Result = IMethodResult.MethodResultStatus.Exception
@@ -614,10 +615,10 @@ Public Class LocationRowType
 
                 Catch ex As Exception
                     If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                        ' Only a SqlException with this exact ErrorCode gets the foreign-key
+                        ' Only a SqlException with this exact Number gets the foreign-key
                         ' wording. Every other failure, SQL or not, uses the generic message
                         ' below.
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

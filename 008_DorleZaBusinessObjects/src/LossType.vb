@@ -441,6 +441,7 @@ Public Class LossType
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim unCheckedRecID As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = unCheckedRecID
                 If Me.RecordExists(iFilterArgs) Then
                     Me.EnforceDelete = True
                     Dim iMethodresult As IMethodResult = Me.DeleteRecordsByFilterArguments(iFilterArgs, False, True) 'pass false for broadcasting, true for ignore warnings
@@ -604,7 +605,7 @@ Public Class LossType
             Case ISystemArguments.ClientTypeIndex.WeldeMexWcf, ISystemArguments.ClientTypeIndex.AzureApi
                 Dim result As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     result.Result = IMethodResult.MethodResultStatus.Failure
@@ -648,10 +649,10 @@ Public Class LossType
         Catch ex As Exception
             Dim sqlExpection As System.Data.SqlClient.SqlException = TryCast(ex, System.Data.SqlClient.SqlException)
             If (sqlExpection IsNot Nothing) Then
-                ' A SqlException with this ErrorCode is reported through the foreign-key
+                ' A SqlException with this Number is reported through the foreign-key
                 ' constraint message. Any other failure gets the generic delete message with the
                 ' exception attached.
-                If (sqlExpection.ErrorCode = -2146232060) Then
+                If (sqlExpection.Number = 547) Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -494,6 +494,7 @@ Public Class Market
 			For i As Integer = 0 To unCheckedValues.Length - 1
 				iPk = unCheckedValues(i)
 				.ClearFilterParameters()
+				.Id = iPk
 				If RecordExists(filterArgs) Then
 					EnforceDelete = True
 					stepResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -647,7 +648,7 @@ Public Class Market
 		Case ISystemArguments.ClientTypeIndex.WCFProxyClient, ISystemArguments.ClientTypeIndex.ExternalClient
 			Dim serverResult As New MethodResult
 			If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, serverResult.ErrorMessage) Then
-				If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+				If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 				serverResult.Result = IMethodResult.MethodResultStatus.Success
 			Else
 				serverResult.Result = IMethodResult.MethodResultStatus.FailValidation
@@ -687,7 +688,7 @@ Public Class Market
 			Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
 		Catch ex As Exception
-			If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+			If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
 				Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 			End If
 			Return New MethodResult("Error Deleting 'Market' Record: " & ex.Message, ex)

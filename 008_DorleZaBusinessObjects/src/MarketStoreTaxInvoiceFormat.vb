@@ -825,7 +825,7 @@ Public Class MarketStoreTaxInvoiceFormat
 			Case ISystemArguments.ClientTypeIndex.WinForms, ISystemArguments.ClientTypeIndex.Web
 				Dim result = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
-					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, ID)
+					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, value)
 					result.Result = IMethodResult.MethodResultStatus.Successful
 				Else
 					result.Result = IMethodResult.MethodResultStatus.GenericError
@@ -880,10 +880,10 @@ Public Class MarketStoreTaxInvoiceFormat
 					Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
 				Catch ex As Exception
-					' A SqlException with this ErrorCode gets its message built by
+					' A SqlException with this Number gets its message built by
 					' CreateForeignKeyConstraintErrorMessage. Every other exception is
 					' reported with its own message.
-					If TypeOf (ex) Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+					If TypeOf (ex) Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
 						'Refer to Microsoft KnowledgeBase Article - 7004900294. 
 						'    See http://www.microsoft.com/technet/support/ee/transform.aspx?ProdName=SQL+Server&ProdVer=2000.00-sql2000&EvtSrc=MSSQLServer&EvtID=546&LCID=1033
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)

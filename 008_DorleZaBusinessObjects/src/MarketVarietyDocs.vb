@@ -1023,6 +1023,7 @@ Public Class MarketVarietyDocs
                             For iLoop As Integer = 0 To unCheckedValues.Length - 1
                                 Dim Id As Integer = CInt(unCheckedValues(iLoop))
                                 .ClearFilterParameters()
+                                .Id("=") = Id
                                 If RecordExists(filterArgs) Then
                                     ' EnforceDelete stays True on this instance after the call,
                                     ' which also changes GetDeleteFilterArguments for later
@@ -1304,7 +1305,7 @@ Public Class MarketVarietyDocs
             Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Service
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     result.Result = IMethodResult.MethodResultStatus.ProviderFailed
@@ -1355,10 +1356,10 @@ Public Class MarketVarietyDocs
 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is reported through
+                    ' A SqlException with this Number is reported through
                     ' CreateForeignKeyConstraintErrorMessage. Any other exception gets the generic
                     ' delete message.
-                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Market Variety Docs' Record: " & ex.Message, ex)

@@ -595,6 +595,7 @@ Public Class Marketer
         For i As Integer = 0 To unCheckedValues.Length - 1
             Dim intUnCheckedId As Integer = CInt(unCheckedValues(i))
             .ClearFilterParameters()
+            .Id = intUnCheckedId
             If RecordExists(objFilter) = True Then
                 Me.EnforceDelete = True
                 Dim result As IMethodResult = Me.DeleteRecordsByFilterArguments(objFilter, False, True)
@@ -798,7 +799,7 @@ Public Class Marketer
             Case ISystemArguments.ClientTypeIndex.Service, ISystemArguments.ClientTypeIndex.DesktopClientSelfHost
                 objResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, objResult.ErrorMessage) = True Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     objResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     objResult.Result = IMethodResult.MethodResultStatus.Failed
@@ -838,7 +839,7 @@ Public Class Marketer
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = &H80131904 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Marketer' Record: " + ex.Message, ex)

@@ -1692,6 +1692,7 @@ Public Class MasterPurchaseOrder
                     For index As Integer = 0 To unCheckedValues.Length - 1
                         Dim uncheckedId As Integer = CInt(unCheckedValues(index))
                         .ClearFilterParameters()
+                        .Id = uncheckedId
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             Dim methResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -2011,7 +2012,7 @@ Public Class MasterPurchaseOrder
 
                 methResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.zalbeRexDelete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.zalbeRexDelete, value)
                     methResult.Result = IMethodResult.MethodResultStatus.zalbeRexOK
                 Else
                     methResult.Result = IMethodResult.MethodResultStatus.zalbeRexError
@@ -2026,10 +2027,10 @@ Public Class MasterPurchaseOrder
 
                     ' 2* If record has been prevously marked as deleted then return OK as it has already
                     ' 	 been deleted.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
-                        Return New MethodResult(IMethodResult.MethodResultStatus.zalbeRexOK)
-                    ElseIf methResult.Result <> IMethodResult.MethodResultStatus.zalbeRexOK Then
+                    If methResult.Result <> IMethodResult.MethodResultStatus.zalbeRexOK Then
                         Return methResult
+                    ElseIf Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                        Return New MethodResult(IMethodResult.MethodResultStatus.zalbeRexOK)
                     End If
 
                     'DO NOT PERFORM ASSOCIATED DELETIONS HERE.  THIS IS TO BE DONE AS A POST TASK
@@ -2063,7 +2064,7 @@ Public Class MasterPurchaseOrder
 
                 Catch ex As Exception
 
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Master Purchase Order' Record: " & ex.Message, ex)

@@ -535,6 +535,7 @@ Public Class MasterPurchaseOrderHandlingUnitSummary
             For ix As Integer = 0 To unCheckedValues.Length - 1
                 Dim _incValue As Integer = CInt(unCheckedValues(ix))
                 .ClearFilterParameters()
+                .Id("=") = _incValue
                 If RecordExists(_filterArgs) Then
                     EnforceDelete = True
                     Dim saveRslt = DeleteRecordsByFilterArguments(_filterArgs, False, True)
@@ -716,7 +717,7 @@ Public Class MasterPurchaseOrderHandlingUnitSummary
             Case ISystemArguments.ClientTypeIndex.RemoteClient, ISystemArguments.ClientTypeIndex.Web
                 Dim deleteData As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, deleteData.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.SoftActionDelete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.SoftActionDelete, value)
                     deleteData.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     deleteData.Result = IMethodResult.MethodResultStatus.Exception
@@ -771,9 +772,9 @@ Public Class MasterPurchaseOrderHandlingUnitSummary
 
         Catch ex As Exception
 
-            ' A SqlException with this ErrorCode gets the foreign-key message built by
+            ' A SqlException with this Number gets the foreign-key message built by
             ' CoreApplication. Any other exception gets the generic delete message.
-            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

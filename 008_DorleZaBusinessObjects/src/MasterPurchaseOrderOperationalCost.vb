@@ -640,6 +640,7 @@ Public Class MasterPurchaseOrderOperationalCost : Inherits BaseBusinessClass
                     For i = 0 To unCheckedValues.Length - 1
                         Dim __id As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = __id
                         If RecordExists(filterArgs) Then
                             ' Ensure there are no incoming links to the record...
                             EnforceDelete = True
@@ -813,7 +814,7 @@ Public Class MasterPurchaseOrderOperationalCost : Inherits BaseBusinessClass
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -828,12 +829,12 @@ Public Class MasterPurchaseOrderOperationalCost : Inherits BaseBusinessClass
                     ' A record whose DeletedDate is already before the server date is reported as
                     ' Success without being touched, unless EnforceDelete is set. This comparison
                     ' happens before the OpenRecord result is examined.
-                    If DeletedDate < MyBase.mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If iResult.Result <> IMethodResult.MethodResultStatus.Success Then
+                        Return iResult
+
+                    ElseIf DeletedDate < MyBase.mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         'can't delete this record (it could be enforced deleted if not for this line).
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
-
-                    ElseIf iResult.Result <> IMethodResult.MethodResultStatus.Success Then
-                        Return iResult
 
                     End If
 
@@ -871,7 +872,7 @@ Public Class MasterPurchaseOrderOperationalCost : Inherits BaseBusinessClass
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         ' Matched
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else

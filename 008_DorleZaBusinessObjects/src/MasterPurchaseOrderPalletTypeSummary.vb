@@ -497,6 +497,7 @@ Public Class MasterPurchaseOrderPalletTypeSummary
                     Dim value As Integer = CInt(unCheckedValues(Count))
                     With filterArgs
                         .ClearFilterParameters()
+                        .Id("=") = value
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             Dim lResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -657,7 +658,7 @@ Public Class MasterPurchaseOrderPalletTypeSummary
                 retStatus = New Torvovia.Core.MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, retStatus.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     retStatus.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -711,8 +712,8 @@ Public Class MasterPurchaseOrderPalletTypeSummary
                     Return New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    Const SQL_SERVER_ERR_CONSTRAINT As Integer = -2146232060 'A foreign key constraint error has occured
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = SQL_SERVER_ERR_CONSTRAINT Then
+                    Const SQL_SERVER_ERR_CONSTRAINT As Integer = 547 'A foreign key constraint error has occured
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = SQL_SERVER_ERR_CONSTRAINT Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Master Purchase Order Pallet Type Summary' Record: " & ex.Message, ex)

@@ -1096,7 +1096,7 @@ Case ISystemArguments.ClientTypeIndex.MobileComms, ISystemArguments.ClientTypeIn
 
 	result = New MethodResult
 	If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-		If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.OnDelete, ID)
+		If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.OnDelete, value)
 		result.Result = IMethodResult.MethodResultStatus.Success
 	Else
 		result.Result = IMethodResult.MethodResultStatus.DataProviderFail
@@ -1150,7 +1150,7 @@ Case Else
 
                 Catch ex As Exception
 
-                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Master Purchase Order Purchased Product' Record: " & ex.Message, ex)

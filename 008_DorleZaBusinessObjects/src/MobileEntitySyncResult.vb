@@ -519,6 +519,7 @@ Public Class MobileEntitySyncResult
                     For q As Integer = 0 To unCheckedValues.Length - 1
                         Dim entityId As Integer = CInt(unCheckedValues(q))
                         .ClearFilterParameters()
+                        .Id = entityId
                         If RecordExists(theArgs) Then
                             Me.EnforceDelete = True
                             Dim oResult As IMethodResult = Me.DeleteRecordsByFilterArguments(theArgs, False, True)
@@ -695,7 +696,7 @@ Public Class MobileEntitySyncResult
 
                 oMethodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, oMethodResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.cDelete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.cDelete, value)
                     oMethodResult.Result = IMethodResult.MethodResultStatus.SUCCESS
                 Else
                     oMethodResult.Result = IMethodResult.MethodResultStatus.DATABASE_ERROR
@@ -756,7 +757,7 @@ Public Class MobileEntitySyncResult
                     ' exception gets the generic text below.
                     If TypeOf ex Is SqlClient.SqlException Then
                         Dim sqlex = DirectCast(ex, SqlClient.SqlException)
-                        If sqlex.ErrorCode = -2146232060 Then
+                        If sqlex.Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

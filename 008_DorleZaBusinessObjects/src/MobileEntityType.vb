@@ -621,6 +621,7 @@ Public Class MobileEntityType
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim RecordToFind As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = RecordToFind
                         If RecordExists(Filter) Then
                             EnforceDelete = True
                             Dim DeleteResult As IMethodResult = DeleteRecordsByFilterArguments(Filter, False, True)
@@ -789,7 +790,7 @@ Public Class MobileEntityType
             Case ISystemArguments.ClientTypeIndex.AppServer, ISystemArguments.ClientTypeIndex.LocalDB
                 Dim DeleteResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, DeleteResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleting, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleting, value)
                     DeleteResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     DeleteResult.Result = IMethodResult.MethodResultStatus.SaveFailed
@@ -845,7 +846,7 @@ Public Class MobileEntityType
 
                     End If
                 Catch ex As Exception
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Mobile Entity Type' Record: " & ex.Message, ex)

@@ -499,6 +499,7 @@ Public Class MyobArJobNumber
                         newObjectId = CInt(unCheckedValues(objectId))
                         '' set up filter condition. 
                         .ClearFilterParameters()
+                        .Id = newObjectId
 
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays True on this instance after the loop.
@@ -694,7 +695,7 @@ Public Class MyobArJobNumber
                     mret = New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mret.ErrorMessage) Then
                         If broadCastEvents Then
-                            Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                            Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         End If
                         mret.Result = IMethodResult.MethodResultStatus.Success
                     Else
@@ -744,7 +745,7 @@ Public Class MyobArJobNumber
 
                     Catch Ex As System.Data.SqlClient.SqlException
 
-                        If Ex.ErrorCode = -2146232060 Then
+                        If Ex.Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(Ex.Message), Ex)
                         Else
                             Return New MethodResult("Error Deleting 'Myob Ar Job Number' Record: " + Ex.Message, Ex)

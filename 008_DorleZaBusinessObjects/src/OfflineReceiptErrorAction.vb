@@ -536,6 +536,7 @@ Public Class OfflineReceiptErrorAction : Inherits BaseBusinessClass
 					For i = 0 To unCheckedValues.Length - 1
 						Dim _childid As Integer = CInt(unCheckedValues(i))
 						.ClearFilterParameters()
+						.Id("=") = _childid
 						If RecordExists(filterArgs) Then
 							EnforceDelete = True
 							Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, broadCastEvents:=False, ignoreWarnings:=True)
@@ -674,7 +675,7 @@ Public Class OfflineReceiptErrorAction : Inherits BaseBusinessClass
 			Case ISystemArguments.ClientTypeIndex.Wpf, ISystemArguments.ClientTypeIndex.Service
 				Dim result As New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.zalbeRexObjectDeleted, ID)
+					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.zalbeRexObjectDeleted, value)
 					result.Result = IMethodResult.MethodResultStatus.ResultOK
 				Else
 					result.Result = IMethodResult.MethodResultStatus.ResultException
@@ -719,7 +720,7 @@ Public Class OfflineReceiptErrorAction : Inherits BaseBusinessClass
 					' CreateForeignKeyConstraintErrorMessage. Every other failure gets the
 					' generic message below.
 					If TypeOf ex Is SqlClient.SqlException Then
-						If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+						If CType(ex, SqlClient.SqlException).Number = 547 Then
 							Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 						End If
 					End If

@@ -566,6 +566,7 @@ Public Class OfflineReceiptSyncError
 
                         recordId = CInt(unCheckedValues(idx))
                         .ClearFilterParameters()
+                        .Id = recordId
 
                         '  Remove the records
                         If RecordExists(filterArgs) Then
@@ -745,7 +746,7 @@ Public Class OfflineReceiptSyncError
             Case ISystemArguments.ClientTypeIndex.WinForm, ISystemArguments.ClientTypeIndex.WebForm
                 Dim mresult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, mresult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     mresult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     mresult.Result = IMethodResult.MethodResultStatus.Failed
@@ -795,7 +796,7 @@ Public Class OfflineReceiptSyncError
                     Return (New MethodResult(IMethodResult.MethodResultStatus.Successful))
 
                 Catch ex As Exception
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Offline Receipt Sync Error' Record: " & ex.Message, ex)

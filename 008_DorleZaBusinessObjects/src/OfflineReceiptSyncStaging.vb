@@ -486,6 +486,7 @@ Partial Public Class OfflineReceiptSyncStaging
             For idx As Integer = 0 To unCheckedValues.Length - 1
                 value = CInt(unCheckedValues(idx))
                 .ClearFilterParameters()
+                .Id("=") = value
                 If RecordExists(qc) = True Then
                     Me.EnforceDelete = True
                     Dim myResult = DeleteRecordsByFilterArguments(qc, False, True)
@@ -627,7 +628,7 @@ Partial Public Class OfflineReceiptSyncStaging
                 Dim myGenericResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myGenericResult.ErrorMessage) Then
                     If broadCastEvents = True Then  'If we choose then send the edit message 
-                        Broadcast(IObjectEvents.zalbeRexAction.delete, Me.ID)                  'Broadcast the save data change
+                        Broadcast(IObjectEvents.zalbeRexAction.delete, value)                  'Broadcast the save data change
                     End If
                     myGenericResult.Result = MethodResultStatus.Success
                 Else
@@ -671,7 +672,7 @@ Partial Public Class OfflineReceiptSyncStaging
             Return New MethodResult(MethodResultStatus.Success)
         Catch ex As Exception
             'See if violation of foreign key constraint 
-            If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                 'Not much we can do - inform user that record re-linking is required.
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else

@@ -574,7 +574,7 @@ Public Class OfflineReceiptSyncStatus
                 Dim resx As New MethodResult
                 With resx
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
-                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         .Result = IMethodResult.MethodResultStatus.Sucessful
                     Else
                         .Result = IMethodResult.MethodResultStatus.FailedWithException
@@ -631,7 +631,7 @@ Public Class OfflineReceiptSyncStatus
                     Return New MethodResult(IMethodResult.MethodResultStatus.Sucessful)
 
                 Catch ex As Exception
-                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Offline Receipt Sync Status' Record: " & ex.Message, ex)

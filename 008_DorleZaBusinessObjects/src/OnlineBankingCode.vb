@@ -1040,6 +1040,7 @@ Public Class OnlineBankingCode
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         value = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id = value
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             Dim methResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -1355,7 +1356,7 @@ Public Class OnlineBankingCode
             ' provider and only maps its answer to a result.
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methResult.ErrorMessage) Then
                 If broadCastEvents Then
-                    Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, ID)
+                    Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                 End If
                 methResult.Result = MethodResultStatus.Success
             Else
@@ -1367,10 +1368,10 @@ Public Class OnlineBankingCode
                 ' The open result is examined only after the already-deleted test.
                 methResult = OpenRecord(value)
                 'Record is already deleted physically or logically.  Neither is required
-                If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
-                    Return New MethodResult(MethodResultStatus.Success)
-                ElseIf methResult.Result <> IMethodResult.MethodResultStatus.Success Then
+                If methResult.Result <> IMethodResult.MethodResultStatus.Success Then
                     Return methResult
+                ElseIf (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
+                    Return New MethodResult(MethodResultStatus.Success)
                 End If
 
                 'Check if the record can be deleted
@@ -1412,7 +1413,7 @@ Public Class OnlineBankingCode
                 ' SQL exceptions with this error code are reported with the foreign-key text built
                 ' by CoreApplication. Every other exception gets the general delete error text,
                 ' and in both cases the exception is returned, not thrown.
-                If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 Else
                     Return New MethodResult("Error Deleting 'Online Banking Code' Record: " & ex.Message, ex)

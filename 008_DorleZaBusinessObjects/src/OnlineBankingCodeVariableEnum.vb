@@ -344,6 +344,7 @@ Public Class OnlineBankingCodeVariableEnum
                         '<! UnChecked - Ensure there is no relationship record -->
                         Dim unCheckedValue As Integer = CInt(unCheckedValues(c))
                         .ClearFilterParameters()
+                        .Id = unCheckedValue
                         If RecordExists(filtArgs) = True Then
                             EnforceDelete = True
                             Dim result = DeleteRecordsByFilterArguments(filtArgs, False, True)
@@ -507,7 +508,7 @@ Public Class OnlineBankingCodeVariableEnum
                 methodResults = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResults.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Removed, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Removed, value)
                     End If
                     methodResults.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -557,11 +558,11 @@ Public Class OnlineBankingCodeVariableEnum
 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is reported through the shared
+                    ' A SqlException with this Number is reported through the shared
                     ' foreign-key constraint message. Every other failure gets the generic text
                     ' plus the exception message.
                     If TypeOf ex Is SqlClient.SqlException AndAlso
-                        CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Online Banking Code Variable Enum' Record: " & ex.Message, ex)

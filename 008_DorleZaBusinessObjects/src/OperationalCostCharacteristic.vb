@@ -666,6 +666,7 @@ Public Class OperationalCostCharacteristic
             For i = 0 To unCheckedValues.Length - 1
                 Dim unCheckedId As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id = unCheckedId
                 If RecordExists(aFilterArguments) Then
                     ' EnforceDelete is left True on this instance after the loop, so later
                     ' DeleteRecord calls on it skip the deleted-date shortcut.
@@ -862,8 +863,8 @@ Public Class OperationalCostCharacteristic
 
     ''' <summary>
     ''' The 0 check uses Equals on the boxed value, so only an Integer 0 is rejected here. The
-    ''' thin and WebApi paths delegate to the data provider and broadcast the current ID rather
-    ''' than value. The rich-client path loads the record into this instance, replacing its
+    ''' thin and WebApi paths delegate to the data provider and broadcast value. The rich-client
+    ''' path loads the record into this instance, replacing its
     ''' current row.
     ''' </summary>
     Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As IMethodResult
@@ -882,7 +883,7 @@ Public Class OperationalCostCharacteristic
                                                                            mrResult.ErrorMessage),
                                         IMethodResult.MethodResultStatus.OK, IMethodResult.MethodResultStatus.CommunicationError)
                 If mrResult.Result = IMethodResult.MethodResultStatus.OK AndAlso broadCastEvents Then
-                    Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, ID)
+                    Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                 End If
                 Return mrResult
         End Select
@@ -940,7 +941,7 @@ Public Class OperationalCostCharacteristic
             ' SqlExceptions with this error code get the foreign-key constraint message. All
             ' other errors are wrapped in the generic delete message.
             If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

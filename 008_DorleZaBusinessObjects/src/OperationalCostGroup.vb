@@ -442,6 +442,7 @@ Public Class OperationalCostGroup
 					For i As Integer = 0 To unCheckedValues.Length - 1
 						Dim record_id As Integer = CType(unCheckedValues(i), Integer)
 						.ClearFilterParameters()
+						.Id("=") = record_id
 						If RecordExists(fa) Then
 							Me.EnforceDelete = True
 							Dim mr As IMethodResult = DeleteRecordsByFilterArguments(fa, False, True)
@@ -599,7 +600,7 @@ Public Class OperationalCostGroup
 				' Call the Data Provider through SysArgs
 				Dim mr As IMethodResult = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
-					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 					mr.Result = IMethodResult.MethodResultStatus.Success
 				Else
 					mr.Result = IMethodResult.MethodResultStatus.[Error]
@@ -638,7 +639,7 @@ Public Class OperationalCostGroup
 					Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
 				Catch ex As Exception
-					If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+					If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					End If
 					Return New MethodResult("Error Deleting 'Operational Cost Group' Record: " & ex.Message, ex)

@@ -464,6 +464,7 @@ Public Class OperationalCostObjectType
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedKey As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = unCheckedKey
                         If RecordExists(args) Then
                             ' EnforceDelete stays True after this call, which changes how
                             ' later DeleteRecord calls on this instance treat records already
@@ -631,7 +632,7 @@ Public Class OperationalCostObjectType
                     result = New Torvovia.Core.MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, ID)
+                            Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                         End If
                         result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                     Else
@@ -677,10 +678,10 @@ Public Class OperationalCostObjectType
                         End If
                         Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
                     Catch ex As Exception
-                        ' A SqlException with this ErrorCode gets its message rebuilt by the
+                        ' A SqlException with this Number gets its message rebuilt by the
                         ' foreign-key message builder. Every other exception gets a generic
                         ' message with its raw text.
-                        If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
                             Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                         Return New Torvovia.Core.MethodResult("Error Deleting 'Operational Cost Object Type' Record: " & ex.Message, ex)

@@ -583,6 +583,7 @@ Public Class OperationalCostTemplate
 
                 ' Delete the record if it exists.
                 .ClearFilterParameters()
+                .Id = cId
                 If RecordExists(args) Then
                     EnforceDelete = True
                     Dim result As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)
@@ -775,7 +776,7 @@ Public Class OperationalCostTemplate
             Case ISystemArguments.ClientTypeIndex.WeldeMexDesktopLib, ISystemArguments.ClientTypeIndex.WeldeMexWebLib
                 Dim result2 As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result2.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                     result2.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     result2.Result = IMethodResult.MethodResultStatus.Unsuccessful
@@ -829,9 +830,9 @@ Public Class OperationalCostTemplate
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
         Catch ex As Exception
-            ' SqlExceptions carrying this ErrorCode get the framework's foreign-key wording. Every
+            ' SqlExceptions carrying this Number get the framework's foreign-key wording. Every
             ' other exception reports its raw message.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Operational Cost Template' Record: " & ex.Message, ex)

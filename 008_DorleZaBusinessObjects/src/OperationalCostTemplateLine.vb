@@ -905,7 +905,7 @@ Public Class OperationalCostTemplateLine
             Case ISystemArguments.ClientTypeIndex.WebClientIIS, ISystemArguments.ClientTypeIndex.WebClientAzure
                 Dim toResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, toResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     toResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     toResult.Result = IMethodResult.MethodResultStatus.WebRequestFailed
@@ -948,9 +948,9 @@ Public Class OperationalCostTemplateLine
 
         Catch ex As Exception
 
-            ' Only a SqlException carrying this ErrorCode is turned into a foreign-key message.
+            ' Only a SqlException carrying this Number is turned into a foreign-key message.
             ' All other exceptions fall through to the general message.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
 

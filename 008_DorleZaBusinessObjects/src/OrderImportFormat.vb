@@ -489,6 +489,7 @@ Public Class OrderImportFormat
                     For i As Int32 = 0 To unCheckedValues.Length - 1
                         Dim Id As Int32 = CType(unCheckedValues(i), Int32)
                         .ClearFilterParameters()
+                        .Id = Id
                         If RecordExists(f) Then
                             Me.EnforceDelete = True
                             Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(f, False, True)
@@ -658,7 +659,7 @@ Public Class OrderImportFormat
                 Dim methodResult1 As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, methodResult1.ErrorMessage) Then
                     If broadCastEvents = True Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     methodResult1.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -703,11 +704,11 @@ Public Class OrderImportFormat
                     End If
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = CType(&H80131904, Int32) Then
-                        'SQL 2008 Running, this is the code for FK constraint violation
+                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
+                        'This is the code for FK constraint violation
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
-                        'Either the SQL Server is 2005 and earlier or it is not a Constraint Error 
+                        'It is not a Constraint Error 
                         Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)
                     End If
                 End Try

@@ -246,6 +246,7 @@ Partial Public Class OrderLine
                         Dim fieldId As Integer = CInt(unCheckedValues(iIndex))
 
                         .ClearFilterParameters()
+                        .Id("=") = fieldId
 
                         'delete link if it exists
                         If RecordExists(filterArgs) Then
@@ -583,7 +584,7 @@ Partial Public Class OrderLine
                 b = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, oMethodResult.ErrorMessage)
                 If b Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                     End If
                     oMethodResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -641,7 +642,7 @@ Partial Public Class OrderLine
                     ' A SqlException with this error code gets the foreign-key message from
                     ' CoreApplication. Any other failure gets the generic delete message.
                     If TypeOf ex Is SqlClient.SqlException _
-                        AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Order Line' Record: " & ex.Message, ex)

@@ -517,6 +517,7 @@ Public Class OrderLinePalletIndicator
                 Dim iRecId As Integer = CInt(unCheckedValues(iIndex))
                 'Ensure the record is removed from the list
                 .ClearFilterParameters()
+                .Id("=") = iRecId
                 If Me.RecordExists(filterArg) Then
                     ' EnforceDelete stays True on this instance after the loop, and DeleteRecord
                     ' reads it on later calls.
@@ -670,7 +671,7 @@ Public Class OrderLinePalletIndicator
             Case ISystemArguments.ClientTypeIndex.ClientServerRemotingServer, ISystemArguments.ClientTypeIndex.ProvidesDalvaVanServices
                 With New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, .ErrorMessage) Then
-                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         .Result = IMethodResult.MethodResultStatus.Successful
                     Else
                         .Result = IMethodResult.MethodResultStatus.Failed
@@ -709,12 +710,12 @@ Public Class OrderLinePalletIndicator
 
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
         Catch ex As Exception
-            ' A SqlException with this ErrorCode is reported through
+            ' A SqlException with this Number is reported through
             ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the generic
             ' message. Failures are returned, not thrown.
             If TypeOf ex Is System.Data.SqlClient.SqlException Then
                 Dim SQLEx As System.Data.SqlClient.SqlException = CType(ex, System.Data.SqlClient.SqlException)
-                If SQLEx.ErrorCode = -2146232060 Then
+                If SQLEx.Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

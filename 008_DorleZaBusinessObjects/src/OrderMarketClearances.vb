@@ -447,6 +447,7 @@ Public Class OrderMarketClearances
                     For nIndex As Integer = 0 To unCheckedValues.Length - 1
                         Dim childId As Integer = unCheckedValues(nIndex)
                         .ClearFilterParameters()
+                        .Id = childId
                         If RecordExists(filterArgs) = True Then
                             ' EnforceDelete stays True on this object after the loop and
                             ' affects later calls to DeleteRecord and
@@ -598,7 +599,7 @@ Public Class OrderMarketClearances
             Case ISystemArguments.ClientTypeIndex.EmbeddedSQL, ISystemArguments.ClientTypeIndex.WebServiceSQL
                 Dim methodresult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodresult.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     methodresult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     methodresult.Result = IMethodResult.MethodResultStatus.WebServiceCommsError
@@ -639,9 +640,9 @@ Public Class OrderMarketClearances
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
-                    ' Only a SqlException with this ErrorCode gets the foreign-key wording.
+                    ' Only a SqlException with this Number gets the foreign-key wording.
                     ' Every other failure is returned with its raw message.
-                    If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Order Market Clearances' Record: " & ex.Message, ex)

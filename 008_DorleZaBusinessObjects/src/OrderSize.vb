@@ -430,6 +430,7 @@ Public Class OrderSize
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedId
                         If RecordExists(CType(filterArgs, IFilterArguments)) Then
                             EnforceDelete = True
                             Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -576,7 +577,7 @@ Public Class OrderSize
                     result = New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         End If
                         result.Result = IMethodResult.MethodResultStatus.Successful
                     Else
@@ -619,7 +620,7 @@ Public Class OrderSize
                         End If
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     Catch ex As Exception
-                        If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                         Return New MethodResult("Error Deleting 'Order Size' Record: " & ex.Message, ex)

@@ -443,6 +443,7 @@ Public Class OrderStatus
                     For i = 0 To unCheckedValues.Length - 1 'Traverse all unChecked values
                         Dim intValue As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = intValue
                         If RecordExists(myFilterArgs) Then
                             EnforceDelete = True
                             Dim deleteResults As IMethodResult = DeleteRecordsByFilterArguments(myFilterArgs, False, True)
@@ -616,7 +617,7 @@ Public Class OrderStatus
                 datMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, datMethodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     datMethodResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -667,7 +668,7 @@ Public Class OrderStatus
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch excep As Exception
-                    If TypeOf excep Is SqlException AndAlso CType(excep, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf excep Is SqlException AndAlso CType(excep, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(excep.Message), excep)
                     Else
                         Return New MethodResult("Error Deleting 'Order Status' Record: " & excep.Message, excep)

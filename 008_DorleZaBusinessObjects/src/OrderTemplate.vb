@@ -857,6 +857,7 @@ Public Class OrderTemplate
                 For i As Integer = 0 To unCheckedValues.Length - 1
                     Dim id As Integer = CInt(unCheckedValues(i))
                     .ClearFilterParameters()
+                    .Id = id
                     If RecordExists(fa) Then
                         EnforceDelete = True
                         result = DeleteRecordsByFilterArguments(fa, False, True)
@@ -1111,7 +1112,7 @@ WHERE OrderTemplateId = @OrderTemplateId and IsOrderedProduct = @IsOrderedProduc
          Case ISystemArguments.ClientTypeIndex.WCF, ISystemArguments.ClientTypeIndex.Dapper
             Dim proxyResult As MethodResult = New MethodResult()
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, proxyResult.ErrorMessage) Then
-                If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete,ID)
+                If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete,value)
                 proxyResult.Result = IMethodResult.MethodResultStatus.Success
             Else
                 proxyResult.Result = IMethodResult.MethodResultStatus.ProxyFailure
@@ -1159,7 +1160,7 @@ WHERE OrderTemplateId = @OrderTemplateId and IsOrderedProduct = @IsOrderedProduc
           If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete,value)
              Return New MethodResult(IMethodResult.MethodResultStatus.Success)
          Catch ex As System.Exception
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Order Template' Record: " & ex.Message, ex)

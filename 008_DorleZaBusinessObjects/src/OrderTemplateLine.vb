@@ -798,6 +798,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim itemId As Integer = unCheckedValues(i)
                 .ClearFilterParameters()
+                .Id("=") = itemId
                 If RecordExists(filterArgs) Then
                     Me.EnforceDelete = True
                     Dim result As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -967,7 +968,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                 myResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.RowDeleted, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.RowDeleted, value)
                     End If
                     myResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -1020,9 +1021,9 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
-            ' SqlExceptions carrying this ErrorCode are given the foreign-key constraint
+            ' SqlExceptions carrying this Number are given the foreign-key constraint
             ' wording from CoreApplication. Every other error gets the generic delete message.
-            If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Order Template Line' Record: " & ex.Message, ex)

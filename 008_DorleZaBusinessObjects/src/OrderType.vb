@@ -442,6 +442,7 @@ Public Class OrderType
             For i = 0 To unCheckedValues.Length - 1
                 Dim myId As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = myId
                 If Me.RecordExists(myFilterArgs) Then
                     With Me
                         Me.EnforceDelete = True
@@ -628,7 +629,7 @@ Public Class OrderType
             Case ISystemArguments.ClientTypeIndex.WebApp, ISystemArguments.ClientTypeIndex.WebService
                 myMeth = New MethodResult()
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, myMeth.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     myMeth.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     myMeth.Result = IMethodResult.MethodResultStatus.DataProviderFailed
@@ -682,7 +683,7 @@ Public Class OrderType
         Catch ex As Exception
             ' SqlExceptions with this error code are reported through the foreign key message.
             ' Any other failure gets the generic delete message.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             myMeth = New MethodResult("Error Deleting 'Order Type' Record: " & ex.Message, ex)

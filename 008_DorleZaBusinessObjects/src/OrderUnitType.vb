@@ -435,6 +435,7 @@ Public Class OrderUnitType
                     For index As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedKey As Integer = CInt(unCheckedValues(index))
                         .ClearFilterParameters()
+                        .Id = unCheckedKey
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim deleteResult As Torvovia.Interfaces.IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -590,7 +591,7 @@ Public Class OrderUnitType
                 result = New Torvovia.Core.MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Good
                 Else
@@ -633,9 +634,9 @@ Public Class OrderUnitType
                     End If
                     Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Good)
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode gets the foreign-key message from
+                    ' A SqlException with this Number gets the foreign-key message from
                     ' CoreApplication. Any other exception returns its own message.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New Torvovia.Core.MethodResult("Error Deleting 'Order Unit Type' Record: " & ex.Message, ex)

@@ -491,6 +491,7 @@ Public Class OrderVariety
                         itemId = CInt(unCheckedValues(count))
 
                         .ClearFilterParameters()
+                        .Id("=") = itemId
                         If RecordExists(myFilterArgs) = True Then
                             Me.EnforceDelete = True
                             Dim myResult As Torvovia.Interfaces.IMethodResult
@@ -666,7 +667,7 @@ Public Class OrderVariety
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, WCFresult.ErrorMessage) = True Then
 
                     If broadCastEvents = True Then
-                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     WCFresult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
@@ -735,7 +736,7 @@ Public Class OrderVariety
                     If TypeOf ex Is System.Data.SqlClient.SqlException Then
                         ' A SqlException with this error code is reported through the foreign-key
                         ' message builder. Every other failure gets the generic delete message.
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -1396,6 +1396,7 @@ Public Overrides Function SaveCheckedListData(datObject As IDataObject, parentOb
 				For iID As Integer = 0 To unCheckedValues.Length - 1
 					Dim unCheckedId As Integer = unCheckedValues(iID)
 					.ClearFilterParameters()
+					.Id = unCheckedId
 					If RecordExists(filterArgs) Then
 						EnforceDelete = True
 						Dim iResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -1615,7 +1616,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
 		Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Mobile
 			Dim oResult As New Torvovia.Core.MethodResult
 			If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, oResult.ErrorMessage) Then
-				If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, ID)
+				If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
 				oResult.Result = IMethodResult.MethodResultStatus.Successful
 			Else
 				oResult.Result = IMethodResult.MethodResultStatus.Unsuccessful
@@ -1653,7 +1654,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
 				If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
 				Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 			Catch ex As Exception
-				If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+				If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
 					Return New Torvovia.Core.MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 				Else
 					Return New MethodResult("Error Deleting 'Order Version Line' Record: " & ex.Message, ex)

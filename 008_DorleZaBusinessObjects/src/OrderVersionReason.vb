@@ -470,6 +470,7 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
 		For idx = 0 To unCheckedValues.Length - 1
 			Dim subId As Integer = CInt(unCheckedValues(idx))
 			.ClearFilterParameters()
+			.Id("=") = subId
 			If RecordExists(filterArgs) Then
 				Me.EnforceDelete = True
 				result = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -675,7 +676,7 @@ End Function
       Case ISystemArguments.ClientTypeIndex.Server, ISystemArguments.ClientTypeIndex.SingleTierClient
         dmrResult = New MethodResult
         If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, dmrResult.ErrorMessage) = True Then
-          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.PreDelete, Me.ID)
+          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.PreDelete, value)
           dmrResult.Result = IMethodResult.MethodResultStatus.Successful
         Else
           dmrResult.Result = IMethodResult.MethodResultStatus.FailedAtClientTier
@@ -724,7 +725,7 @@ End Function
 
     Catch ex As Exception
 
-			If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = CType(-2146232060, Integer) Then
+			If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
 				'SQL db-level Relational Integrity Error so let's make the message a bit more 
 				'preferable/readable for the consumer.
 				Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)

@@ -220,6 +220,7 @@ Partial Public Class PackJob
                     For _Index As Integer = 0 To unCheckedValues.Length - 1
                         Dim _Id As Integer = CInt(unCheckedValues(_Index))
                         .ClearFilterParameters()
+                        .Id("=") = _Id
                         If RecordExists(_FilterArguments) Then
                             ' EnforceDelete stays True on this object after the loop ends.
                             EnforceDelete = True
@@ -513,7 +514,7 @@ Partial Public Class PackJob
                 ' failure through ErrorMessage.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, oReturn.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     End If
                     oReturn.Result = IMethodResult.MethodResultStatus.OK
                 Else
@@ -562,7 +563,7 @@ Partial Public Class PackJob
                 Catch ex As Exception
                     ' A matching SqlException is reported with a foreign key constraint message.
                     ' Any other failure gets a generic message that includes the exception text.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Pack Job' Record: " & ex.Message, ex)

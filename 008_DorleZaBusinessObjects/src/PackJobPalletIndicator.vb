@@ -891,7 +891,7 @@ Public Class PackJobPalletIndicator
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.zalbeRexActionDelete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.zalbeRexActionDelete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -944,9 +944,9 @@ Public Class PackJobPalletIndicator
 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' Only a SqlException with this exact ErrorCode gets the foreign key message
+                    ' Only a SqlException with this exact Number gets the foreign key message
                     ' from CoreApplication; everything else is reported with its raw message.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Pack Job Pallet Indicator' Record: " & ex.Message, ex)

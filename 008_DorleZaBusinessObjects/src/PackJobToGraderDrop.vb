@@ -612,6 +612,8 @@ Inherits BaseBusinessClass
 
                   iValue = CType(unCheckedValues(i), Integer)
                   .ClearFilterParameters()
+                  .PackJobId("=") = iParentId
+                  .GraderDropId("=") = iValue
 
                   If RecordExists(filter) Then
                      EnforceDelete = True
@@ -813,7 +815,7 @@ Inherits BaseBusinessClass
             oResult = New MethodResult
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, oResult.ErrorMessage) Then
                ' Yes thus Broadcast the Event
-               If broadCastEvents Then Broadcast(zalbeRexAction.DeleteRecord, Me.ID)
+               If broadCastEvents Then Broadcast(zalbeRexAction.DeleteRecord, value)
                oResult.Result = Success
             Else
                oResult.Result = FailedDueToBusinessRuleException
@@ -829,10 +831,10 @@ Inherits BaseBusinessClass
                ' Success without deleting anything. This test runs before the result of OpenRecord
                ' is checked.
                oResult = OpenRecord(value)
-               If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
-                  Return New MethodResult(Success)
-               ElseIf oResult.Result <> Success Then
+               If oResult.Result <> Success Then
                   Return oResult
+               ElseIf DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                  Return New MethodResult(Success)
                End If
 
                ' The lock check always runs with warnings ignored here, whatever ignoreWarnings
@@ -873,7 +875,7 @@ Inherits BaseBusinessClass
             Catch ex As Exception
                ' This error code is treated as a foreign key conflict and reworded through
                ' CreateForeignKeyConstraintErrorMessage. Other errors return the raw message.
-               If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+               If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                   Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                End If
                Return New MethodResult("Error Deleting 'Pack Job To Grader Drop' Record: " & ex.Message, ex)

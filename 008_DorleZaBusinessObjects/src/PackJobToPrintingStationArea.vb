@@ -572,6 +572,8 @@ Public Class PackJobToPrintingStationArea
                     Dim removeId = CInt(unCheckedValues(counter))
                     With fa
                         .ClearFilterParameters()
+                        .PackJobId() = parentKeyId
+                        .PrintingStationAreaId() = removeId
 
                         If RecordExists(fa) Then
                             'do remove
@@ -746,7 +748,7 @@ Public Class PackJobToPrintingStationArea
                 Dim methRet As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, Me.EnforceDelete, methRet.ErrorMessage) Then
 
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.RecordDelete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.RecordDelete, value)
 
                     methRet.Result = IMethodResult.MethodResultStatus.Complete
                 Else
@@ -806,10 +808,10 @@ Public Class PackJobToPrintingStationArea
 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode gets its message from
+                    ' A SqlException with this Number gets its message from
                     ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the
                     ' generic prefix.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         ret = New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         ret = New MethodResult("Error Deleting 'Pack Job To Printing Station Area' Record: " & ex.Message, ex)

@@ -489,6 +489,7 @@ Public Class PackStatus
           For index As Integer = 0 To unCheckedValues.Length - 1  'This is a list of record IDs we should delete
             Dim itemId As Integer = CInt(unCheckedValues(index))
             .ClearFilterParameters()
+            .Id = itemId
             If Me.RecordExists(filterArgs) Then
               ' EnforceDelete stays True on this instance after the loop, which affects later
               ' DeleteRecord calls.
@@ -623,7 +624,7 @@ Public Class PackStatus
       Case ISystemArguments.ClientTypeIndex.SoftLoad, ISystemArguments.ClientTypeIndex.MultiUserSoftLoad
         Dim lresult As New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, lresult.ErrorMessage) Then
-          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.DELETE, Me.ID)
+          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
           lresult.Result = IMethodResult.MethodResultStatus.Successful
         Else
           lresult.Result = IMethodResult.MethodResultStatus.DatabaseError
@@ -672,9 +673,9 @@ Public Class PackStatus
         Catch ex As Exception
           'References in other tables can cause Delete to fail (Because of Db constraints)
           If TypeOf ex Is System.Data.SqlClient.SqlException Then
-            ' A SqlException with this ErrorCode gets the foreign key message built by
+            ' A SqlException with this Number gets the foreign key message built by
             ' CoreApplication; every other exception gets the generic message below.
-            If (CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060) Then
+            If (CType(ex, System.Data.SqlClient.SqlException).Number = 547) Then
               Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
           End If

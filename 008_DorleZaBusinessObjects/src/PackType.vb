@@ -951,7 +951,7 @@ Public Class PackType
                 With iMethodResult
                     If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.delete, Me.ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                         End If
                         .Result = IMethodResult.MethodResultStatus.Success
                     Else
@@ -1008,7 +1008,7 @@ Public Class PackType
 
         Catch ex As Exception
             If TypeOf ex Is SqlClient.SqlException Then
-                If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

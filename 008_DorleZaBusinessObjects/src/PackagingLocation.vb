@@ -622,6 +622,7 @@ Public Class PackagingLocation
       For i As Integer = 0 To unCheckedValues.Length - 1
         propValue = CType(unCheckedValues(i), Integer)
         .ClearFilterParameters()
+        .Id = propValue
         If RecordExists(filterArgs) Then
           ' This sets the instance flag, and it stays set for later deletes on this object.
           EnforceDelete = True
@@ -791,7 +792,7 @@ Public Class PackagingLocation
       m = New MethodResult
       If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, m.ErrorMessage) Then
         If broadCastEvents Then
-          Me.Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+          Me.Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
         End If
         m.Result = IMethodResult.MethodResultStatus.Success
       Else
@@ -845,9 +846,9 @@ Public Class PackagingLocation
 
       Return New MethodResult(IMethodResult.MethodResultStatus.Success)
     Catch ex As Exception
-      ' Only a SqlException with this ErrorCode is reported through the foreign-key message.
+      ' Only a SqlException with this Number is reported through the foreign-key message.
       ' Every other exception gets the generic delete message.
-      If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+      If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
       End If
       Return New MethodResult("Error Deleting 'Packaging Location' Record: " & ex.Message, ex)

@@ -1402,7 +1402,7 @@ Public Class PackagingMaterial
                 Dim rsltObjectType As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rsltObjectType.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
 
                     rsltObjectType.Result = IMethodResult.MethodResultStatus.Successful
@@ -1461,9 +1461,9 @@ Public Class PackagingMaterial
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
                     Select Case True
-                        ' SqlExceptions with this ErrorCode are reported through the foreign-key
+                        ' SqlExceptions with this Number are reported through the foreign-key
                         ' constraint message. Every other exception gets the generic delete text.
-                        Case TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060
+                        Case TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         Case Else
                             Return New MethodResult("Error Deleting 'Packaging Material' Record: " & ex.Message, ex)

@@ -956,6 +956,7 @@ End Property
         For i As Integer = 0 To unCheckedValues.Length - 1
           Dim tId As Integer = CInt(unCheckedValues(i))
           .ClearFilterParameters()
+          .Id("=") = tId
           
 
           If RecordExists(filterArgs) Then
@@ -2232,7 +2233,7 @@ End Property
       Case ISystemArguments.ClientTypeIndex.MVC16s, ISystemArguments.ClientTypeIndex.MVC32r
         mr = New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
-          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.eRadDelete, Me.ID)
+          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.eRadDelete, value)
           mr.Result = IMethodResult.MethodResultStatus.Success
         Else
           mr.Result = IMethodResult.MethodResultStatus.WCFErrorOnCrud
@@ -2293,7 +2294,7 @@ End Property
           ' SQL errors with this code get the message built by
           ' CoreApplication.CreateForeignKeyConstraintErrorMessage. Every other exception gets the
           ' generic message below.
-          If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           End If
           Return New MethodResult("Error Deleting 'Packaging Material Receipt' Record: " & ex.Message, ex)

@@ -721,6 +721,7 @@ Public Class PackagingMaterialReceiptMaterial
                     Dim optionId As Integer = CInt(unCheckedValues(i))
 
                     .ClearFilterParameters()
+                    .Id = optionId
 
                     If RecordExists(filterArgs) Then
                         Me.EnforceDelete = True
@@ -947,7 +948,7 @@ Public Class PackagingMaterialReceiptMaterial
             ' ======================================
             Dim iMethodResult As New Torvovia.Core.MethodResult
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, iMethodResult.ErrorMessage) Then
-                If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.objectDeleted, Me.ID)
+                If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.objectDeleted, value)
                 iMethodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
             Else
                 iMethodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.DataStoreFailure
@@ -1000,7 +1001,7 @@ Public Class PackagingMaterialReceiptMaterial
             ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the generic
             ' message below.
             If (TypeOf ex Is Data.SqlClient.SqlException) Then
-                If DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                     Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

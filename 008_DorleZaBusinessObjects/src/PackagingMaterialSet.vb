@@ -1318,7 +1318,7 @@ Public Class PackagingMaterialSet
             Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WinForms, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.TabletPC
                 Dim result As IMethodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.saDelete, ID)
+                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.saDelete, value)
                     result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful
                 Else
                     result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Failed
@@ -1363,9 +1363,9 @@ Public Class PackagingMaterialSet
                     If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.saDelete, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
-                    ' Only a SqlException with this ErrorCode gets the foreign key message.
+                    ' Only a SqlException with this Number gets the foreign key message.
                     ' Every other failure is wrapped with its raw message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Packaging Material Set' Record: " & ex.Message, ex)

@@ -715,6 +715,7 @@ Public Class PackagingMaterialSetMaterial
           For i As Integer = 0 To unCheckedValues.Length - 1
             value = unCheckedValues(i)
             .ClearFilterParameters()
+            .Id("=") = value
             If RecordExists(filterArgs) Then
               ' EnforceDelete stays True on this object after the method returns.
               Me.EnforceDelete = True
@@ -889,7 +890,7 @@ Public Class PackagingMaterialSetMaterial
         Case ISystemArguments.ClientTypeIndex.Service, ISystemArguments.ClientTypeIndex.WebClient
           Dim methRes As New MethodResult
           If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methRes.ErrorMessage) Then
-            If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+            If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
             methRes.Result = MethodResultStatus.Success
           Else
             methRes.Result = MethodResultStatus.DeleteRecordUnsuccessful
@@ -936,10 +937,10 @@ Public Class PackagingMaterialSetMaterial
             Return New MethodResult(MethodResultStatus.Success)
 
           Catch ex As Exception
-            ' A SqlException with this error code has its message reworded by
+            ' A SqlException with this error number has its message reworded by
             ' CreateForeignKeyConstraintErrorMessage. Any other exception is returned with its own
             ' message.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = &H80131904 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
               Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
               Return New MethodResult("Error Deleting 'Packaging Material Set Material' Record: " & ex.Message, ex)

@@ -523,6 +523,7 @@ Public Class PackagingMaterialSupplier
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim idPrimary As Integer = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id = idPrimary
                         If RecordExists(myFilterArguments) Then
                             ' EnforceDelete stays True on this object after the loop and affects
                             ' any later DeleteRecord call on it.
@@ -706,7 +707,7 @@ Public Class PackagingMaterialSupplier
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -774,9 +775,9 @@ Public Class PackagingMaterialSupplier
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode gets the foreign-key message. Every other
+                    ' A SqlException with this Number gets the foreign-key message. Every other
                     ' exception gets the generic delete message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Packaging Material Supplier' Record: " & ex.Message, ex)

@@ -805,7 +805,7 @@ Public Class PackagingMaterialToPackagingMaterialSupplier
                 ' The provider receives EnforceDelete and ignoreWarnings as set on this
                 ' instance and call.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, jsonDeleteResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     jsonDeleteResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     jsonDeleteResult.Result = IMethodResult.MethodResultStatus.FailedWithError
@@ -872,7 +872,7 @@ Public Class PackagingMaterialToPackagingMaterialSupplier
             Else
 
                 ' This error code indicates that the error is caused by a foreign key constraint error.
-                If sqlExc.ErrorCode = -2146232060 Then
+                If sqlExc.Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

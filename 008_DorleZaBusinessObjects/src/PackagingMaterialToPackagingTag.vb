@@ -603,6 +603,8 @@ Public Class PackagingMaterialToPackagingTag
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim recId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .PackagingMaterialId("=") = parentKeyId
+                        .IdentifyingTagId("=") = recId
                         If RecordExists(childArgs) Then
                             ' EnforceDelete is left True on this instance after the loop, so later
                             ' DeleteRecord and GetDeleteFilterArguments calls on it behave as
@@ -758,7 +760,7 @@ Public Class PackagingMaterialToPackagingTag
                 Dim rdpRes As New MethodResult
                 With rdpRes
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rdpRes.ErrorMessage) Then
-                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.delete_item, ID)
+                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.delete_item, value)
                         .Result = IMethodResult.MethodResultStatus.Success
                     Else
                         .Result = IMethodResult.MethodResultStatus.Failure
@@ -796,7 +798,7 @@ Public Class PackagingMaterialToPackagingTag
                     If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.delete_item, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then    ' Foreign key constraint
+                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then    ' Foreign key constraint
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Packaging Material To Packaging Tag' Record: " + ex.Message, ex)

@@ -606,6 +606,7 @@ Public Class PackagingMaterialTransaction
           For i As Integer = 0 To unCheckedValues.Length - 1
             iUnCheckedValue = CInt(unCheckedValues(i))
             .ClearFilterParameters()
+            .Id = iUnCheckedValue
             If Me.RecordExists(filterArgs) Then
               Me.EnforceDelete = True
               Dim rslt As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -770,7 +771,7 @@ Public Class PackagingMaterialTransaction
         Dim bResultRemote As New MethodResult
         If Me.mSysArgs.DalvaVanProvider.DeleteRecord(DirectCast(Me, Torvovia.Interfaces.IDataObject), value, ignoreWarnings, Me.EnforceDelete, bResultRemote.ErrorMessage) Then
           If broadCastEvents = True Then
-            Me.Broadcast(IObjectEvents.zalbeRexAction.itemDeleted, Me.ID)
+            Me.Broadcast(IObjectEvents.zalbeRexAction.itemDeleted, value)
           End If
           bResultRemote.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
         Else
@@ -815,7 +816,7 @@ Public Class PackagingMaterialTransaction
           Return New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
           If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso
-            DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           Else
             Return New MethodResult("Error Deleting 'Packaging Material Transaction' Record: " & ex.Message, ex)

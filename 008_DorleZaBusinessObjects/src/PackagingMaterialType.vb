@@ -437,6 +437,7 @@ Public Class PackagingMaterialType : Inherits Torvovia.Core.BaseBusinessClass
             For iCx As Integer = 0 To unCheckedValues.Length - 1
                 Dim packagingMaterialTypeId As Integer = CInt(unCheckedValues(iCx))
                 .ClearFilterParameters()
+                .Id("=") = packagingMaterialTypeId
                 If RecordExists(args) Then
                     ' record exists delete
                     EnforceDelete = True
@@ -584,7 +585,7 @@ Public Class PackagingMaterialType : Inherits Torvovia.Core.BaseBusinessClass
                 Dim r As IMethodResult
                 r = New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, r.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     r.Result = IMethodResult.MethodResultStatus.OK
                 Else
                     r.Result = IMethodResult.MethodResultStatus.SaveError
@@ -627,7 +628,7 @@ Public Class PackagingMaterialType : Inherits Torvovia.Core.BaseBusinessClass
             'get the exact SQL error code
             If TypeOf (ex) Is System.Data.SqlClient.SqlException Then
                 'check for constraint error...
-                If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -690,6 +690,7 @@ Public Class PackagingPurchaseOrders
                     For i = 0 To unCheckedValues.Length - 1
                         val = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id = val
                         If RecordExists(checkFilterArgs) Then
                             'Unchecked value exists in the Database as a sub record.  Delete it.
                             EnforceDelete = True
@@ -873,7 +874,7 @@ Public Class PackagingPurchaseOrders
             Case ISystemArguments.ClientTypeIndex.CL_DESKTOP, ISystemArguments.ClientTypeIndex.CL_UNITTEST
                 Dim rtn As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, rtn.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.record_deleted, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.record_deleted, value)
                     rtn.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     rtn.Result = IMethodResult.MethodResultStatus.Failed
@@ -914,7 +915,7 @@ Public Class PackagingPurchaseOrders
                     ' A SqlException with this error code is reported through the foreign-key
                     ' message helper. Any other exception gets a generic delete message. Both
                     ' come back as results, not exceptions.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

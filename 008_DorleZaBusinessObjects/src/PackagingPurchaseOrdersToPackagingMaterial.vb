@@ -858,7 +858,7 @@ Public Class PackagingPurchaseOrdersToPackagingMaterial
                 retResult = New MethodResult
                 If (mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, retResult.ErrorMessage)) Then
                     If (broadCastEvents) Then
-                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, ID)
+                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     retResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
@@ -902,7 +902,7 @@ Public Class PackagingPurchaseOrdersToPackagingMaterial
 
                 Catch exc As Exception
                     ' Deal with SQL delete Exceptions
-                    If TypeOf exc Is SqlException AndAlso CType(exc, SqlException).ErrorCode = &H80131904 Then
+                    If TypeOf exc Is SqlException AndAlso CType(exc, SqlException).Number = 547 Then
                         retResult = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(exc.Message), exc)
                         Exit Try
                     End If

@@ -679,6 +679,7 @@ Public Class Packer
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim checkedId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = checkedId
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             Dim mr As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -840,7 +841,7 @@ Public Class Packer
             Case ISystemArguments.ClientTypeIndex.Winform, ISystemArguments.ClientTypeIndex.WebApi
                 Dim mr As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.actionDelete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.actionDelete, value)
                     mr.Result = IMethodResult.MethodResultStatus.ResultOk
                 Else
                     mr.Result = IMethodResult.MethodResultStatus.ServerError
@@ -851,10 +852,10 @@ Public Class Packer
                     Dim mr As IMethodResult = OpenRecord(value)
 
                     'Special case for a record that is already deleted
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
-                        Return New MethodResult(IMethodResult.MethodResultStatus.ResultOk)
-                    ElseIf mr.Result <> IMethodResult.MethodResultStatus.ResultOk Then
+                    If mr.Result <> IMethodResult.MethodResultStatus.ResultOk Then
                         Return mr
+                    ElseIf Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+                        Return New MethodResult(IMethodResult.MethodResultStatus.ResultOk)
                     End If
 
                     ' Warnings are ignored at this point, so only errors such as current
@@ -887,7 +888,7 @@ Public Class Packer
                 Catch ex As Exception
                     ' A SqlException with this error code gets the foreign key message. Any
                     ' other exception gets a generic message that includes its text.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Packer' Record: " & ex.Message, ex)

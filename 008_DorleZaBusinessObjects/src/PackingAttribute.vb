@@ -789,6 +789,7 @@ Imports DorleZa.Models
                     For index As Integer = 0 To unCheckedValues.Length - 1
                         myId = CInt(unCheckedValues(index))
                         .ClearFilterParameters()
+                        .Id = myId
 
                         If Me.RecordExists(filterArgs) Then
                             EnforceDelete = True
@@ -988,7 +989,7 @@ Imports DorleZa.Models
             Case ISystemArguments.ClientTypeIndex.API, ISystemArguments.ClientTypeIndex.SERVICE
                 With New MethodResult
                     If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, .ErrorMessage) Then
-                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         .Result = IMethodResult.MethodResultStatus.Successful
                     Else
                         .Result = IMethodResult.MethodResultStatus.ServerError
@@ -1004,11 +1005,11 @@ Imports DorleZa.Models
                     ' A DeletedDate earlier than the server's current date counts as already
                     ' deleted. Unless EnforceDelete is set, that returns Successful with no
                     ' further work, which makes repeat deletes harmless.
-                    If Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Me.EnforceDelete = False Then
+                    If result.Result <> IMethodResult.MethodResultStatus.Successful Then
+                        Return result
+                    ElseIf Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Me.EnforceDelete = False Then
                         'only return result success if already deleted and delete not being enforced
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
-                    ElseIf result.Result <> IMethodResult.MethodResultStatus.Successful Then
-                        Return result
                     End If
 
                     'Is this delete OK?'
@@ -1052,7 +1053,7 @@ Imports DorleZa.Models
                     If TypeOf e Is SqlClient.SqlException Then
                         Dim sqlError As SqlClient.SqlException = e
                         'Foreign key constraint error occurred (e.g. record in use)
-                        If sqlError.ErrorCode = -2146232060 Then
+                        If sqlError.Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(e.Message), e)
                         End If
                     End If

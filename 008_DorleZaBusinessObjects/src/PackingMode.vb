@@ -606,7 +606,7 @@ Public Class PackingMode
                 deleteResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, deleteResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.rDelete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.rDelete, value)
                     End If
                     deleteResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -664,10 +664,10 @@ Public Class PackingMode
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
             If TypeOf ex Is SqlClient.SqlException Then
-                ' A SqlException with this ErrorCode gets its message from
+                ' A SqlException with this Number gets its message from
                 ' CreateForeignKeyConstraintErrorMessage. All other exceptions fall through to the
                 ' generic message below.
-                If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, SqlClient.SqlException).Number = 547 Then
 
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If

@@ -549,6 +549,7 @@ Public Class PackoutReportFormat
             For index = 0 To unCheckedValues.Length - 1
                 Dim value As Integer = CInt(unCheckedValues(index))
                 .ClearFilterParameters()
+                .Id = value
                 If RecordExists(filterArgs) = True Then
                     Me.EnforceDelete = True
                     Dim mr As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -721,7 +722,7 @@ Public Class PackoutReportFormat
                 Dim mr As New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     mr.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
@@ -762,7 +763,7 @@ Public Class PackoutReportFormat
             End If
             Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Return New Torvovia.Core.MethodResult("Error Deleting 'Packout Report Format' Record: " & ex.Message, ex)
         End Try
 

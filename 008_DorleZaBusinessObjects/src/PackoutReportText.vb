@@ -759,6 +759,7 @@ Public Class PackoutReportText
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         iID = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = iID
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             result = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -1003,7 +1004,7 @@ Public Class PackoutReportText
                 Dim deleteMethod = New MethodResult
                 If (mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, deleteMethod.ErrorMessage)) Then
 
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 
                     deleteMethod.Result = IMethodResult.MethodResultStatus.OK
                 Else
@@ -1062,7 +1063,7 @@ Public Class PackoutReportText
                     Return New MethodResult(IMethodResult.MethodResultStatus.OK)
                 Catch ex As Exception
                     If TypeOf ex Is SqlClient.SqlException Then
-                        If DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

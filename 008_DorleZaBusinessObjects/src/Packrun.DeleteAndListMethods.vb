@@ -37,7 +37,7 @@ Partial Public Class Packrun
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete,
                                                          returnValue.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     returnValue.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -52,10 +52,10 @@ Partial Public Class Packrun
                     ' the database, unless EnforceDelete asks for the row to be removed
                     ' anyway. The date comes from the server through mDbTransaction, not from
                     ' the local clock.
-                    If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (Not EnforceDelete) Then
-                        Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
-                    ElseIf returnValue.Result <> IMethodResult.MethodResultStatus.Successful Then
+                    If returnValue.Result <> IMethodResult.MethodResultStatus.Successful Then
                         Return returnValue
+                    ElseIf (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (Not EnforceDelete) Then
+                        Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
 
                     ' DeleteRecordOK must pass before any child is removed, so a refused
@@ -91,10 +91,10 @@ Partial Public Class Packrun
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
                     If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                        ' Only a SqlException with this ErrorCode gets the foreign-key
+                        ' Only a SqlException with this Number gets the foreign-key
                         ' message. Every other exception, SQL or not, falls through to the
                         ' generic message below.
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

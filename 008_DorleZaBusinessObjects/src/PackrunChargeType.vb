@@ -1140,6 +1140,7 @@ Public Class PackrunChargeType
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         id = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = id
                         If RecordExists(filter) Then
                             EnforceDelete = True
                             Dim oResultDelete As IMethodResult = DeleteRecordsByFilterArguments(filter, False, True)
@@ -1393,7 +1394,7 @@ Public Class PackrunChargeType
                            )
                     ' Deletes through the remote provider broadcast only when the provider
                     ' reports success.
-                    If .Result = IMethodResult.MethodResultStatus.Success AndAlso broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DataDeleted, ID)
+                    If .Result = IMethodResult.MethodResultStatus.Success AndAlso broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DataDeleted, value)
                 End With
                 Return oResult
 
@@ -1440,7 +1441,7 @@ Public Class PackrunChargeType
                     Return (New MethodResult(IMethodResult.MethodResultStatus.Success))
                 Catch ex As Exception
                     If TypeOf ex Is SqlException Then
-                        If CType(ex, SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlException).Number = 547 Then
                             'Foreign Key conflict - supply user-friendly error message
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If

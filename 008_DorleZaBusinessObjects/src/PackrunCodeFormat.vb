@@ -437,6 +437,7 @@ Imports DorleZa.DapperObjects
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         myId = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = myId
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -601,7 +602,7 @@ Imports DorleZa.DapperObjects
                 Case ISystemArguments.ClientTypeIndex.WebClient, ISystemArguments.ClientTypeIndex.WcfClient
                     Dim r As New MethodResult
                     If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, r.ErrorMessage) Then
-                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         r.Result = IMethodResult.MethodResultStatus.Successful
                     Else
                         r.Result = IMethodResult.MethodResultStatus.Unsuccessful
@@ -616,10 +617,10 @@ Imports DorleZa.DapperObjects
                         ' This test runs before the OpenRecord result is checked. If the stored
                         ' DeletedDate is earlier than the server's current date and EnforceDelete
                         ' is off, success is returned without running the delete command.
-                        If Me.DeletedDate < CType(mSysArgs, ISystemArguments).GetServerDate(mDbTransaction) And Not EnforceDelete Then
-                            Return New MethodResult(MethodResultStatus.Successful)
-                        ElseIf myResult.Result <> MethodResultStatus.Successful Then
+                        If myResult.Result <> MethodResultStatus.Successful Then
                             Return myResult
+                        ElseIf Me.DeletedDate < CType(mSysArgs, ISystemArguments).GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                            Return New MethodResult(MethodResultStatus.Successful)
                         End If
 
                         ' Called with ignoreWarnings True, so only an error message stops the
@@ -644,10 +645,10 @@ Imports DorleZa.DapperObjects
                         If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         Return New MethodResult(MethodResultStatus.Successful)
                     Catch ex As Exception
-                        ' A SqlException with this ErrorCode has its message passed through the
+                        ' A SqlException with this Number has its message passed through the
                         ' foreign-key message builder. Any other failure is reported with the raw
                         ' exception message.
-                        If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         Else
                             Return New MethodResult("Error Deleting 'Packrun Code Format' Record: " & ex.Message, ex)

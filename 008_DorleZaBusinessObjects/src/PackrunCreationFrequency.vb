@@ -447,6 +447,7 @@ Public Class PackrunCreationFrequency
                     For ctr = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CType(unCheckedValues(ctr), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedId
                         If RecordExists(filterArgs) Then
                             ' invoke a Hard Delete of this record
                             MyBase.EnforceDelete = True
@@ -620,7 +621,7 @@ Public Class PackrunCreationFrequency
             Case ISystemArguments.ClientTypeIndex.Mobile, ISystemArguments.ClientTypeIndex.Cms
                 result = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, MyBase.EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.SoftDelete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.SoftDelete, value)
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     result.Result = IMethodResult.MethodResultStatus.Fail
@@ -636,12 +637,12 @@ Public Class PackrunCreationFrequency
                     ' A record whose DeletedDate is earlier than server time counts as already
                     ' soft deleted. It returns success with no SQL, unless EnforceDelete is set.
                     ' This test comes before the OpenRecord result is examined.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not MyBase.EnforceDelete Then
-                        ' Already Soft Deleted - Neither OK nor Warning
-                        Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
-                    ElseIf result.Result <> IMethodResult.MethodResultStatus.Successful Then
+                    If result.Result <> IMethodResult.MethodResultStatus.Successful Then
                         ' deal with NOT Successful
                         Return result
+                    ElseIf Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not MyBase.EnforceDelete Then
+                        ' Already Soft Deleted - Neither OK nor Warning
+                        Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
 
                     ' no records or soft-deletion or "OK Delete Warning" encountered, 
@@ -693,7 +694,7 @@ Public Class PackrunCreationFrequency
                     ' Exceptions matching this check are reported with the foreign-key constraint
                     ' message. Every other exception gets the generic delete message with its own
                     ' text.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Packrun Creation Frequency' Record: " & ex.Message, ex)

@@ -453,6 +453,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
           For i As Integer = 0 To unCheckedValues.Length - 1
             Dim value As Integer = unCheckedValues(i)
             .ClearFilterParameters()
+            .Id = value
             If RecordExists(args) Then
               EnforceDelete = True
               Dim result As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)
@@ -631,7 +632,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         End If
 
         If broadCastEvents Then
-          Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, ID)
+          Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, value)
         End If
 
         obj.Result = IMethodResult.MethodResultStatus.OK
@@ -680,9 +681,9 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
         Catch ex As Exception
           If TypeOf ex Is System.Data.SqlClient.SqlException Then
-            ' Only a SqlException with this ErrorCode gets the foreign-key constraint message.
+            ' Only a SqlException with this Number gets the foreign-key constraint message.
             ' Every other exception gets the generic text below.
-            If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
               Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
           End If

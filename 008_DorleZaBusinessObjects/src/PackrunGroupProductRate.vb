@@ -556,6 +556,7 @@ Public Class PackrunGroupProductRate
                     For n As Integer = 0 To unCheckedValues.Length - 1
                         Dim idToRemove As Integer = unCheckedValues(n)
                         .ClearFilterParameters()
+                        .Id("=") = idToRemove
 
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
@@ -721,7 +722,7 @@ Public Class PackrunGroupProductRate
                 result = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.delRec, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.delRec, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -770,7 +771,7 @@ Public Class PackrunGroupProductRate
                     ' SQL errors with this code are reworded through
                     ' CreateForeignKeyConstraintErrorMessage. Any other exception returns its
                     ' raw message.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Packrun Group Product Rate' Record: " & ex.Message, ex)

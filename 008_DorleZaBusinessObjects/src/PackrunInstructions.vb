@@ -557,6 +557,7 @@ Public Class PackrunInstructions
                     For cnt = 0 To unCheckedValues.Length - 1
                         ckeckedId = CInt(unCheckedValues(cnt))
                         .ClearFilterParameters()
+                        .Id("=") = ckeckedId
                         If Me.RecordExists(filterAgs) = True Then
 
                             ' EnforceDelete stays True on this instance after the loop. A
@@ -857,9 +858,9 @@ Public Class PackrunInstructions
 
                 Catch ex As Exception
 
-                    ' A SqlException with this ErrorCode is reported with the foreign key
+                    ' A SqlException with this Number is reported with the foreign key
                     ' constraint message. Every other failure reports its raw message.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Packrun Instructions' Record: " & ex.Message, ex)

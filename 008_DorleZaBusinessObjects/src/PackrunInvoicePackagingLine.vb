@@ -720,6 +720,7 @@ Public Class PackrunInvoicePackagingLine
 					For i As Integer = 0 To unCheckedValues.Length - 1
 						Dim id As Integer = CInt(unCheckedValues(i))
 						.ClearFilterParameters()
+						.Id("=") = id
 						If RecordExists(filterArgs) Then
 							EnforceDelete = True
 							myResults = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -926,7 +927,7 @@ Public Class PackrunInvoicePackagingLine
 			Case ISystemArguments.ClientTypeIndex.RepSys, ISystemArguments.ClientTypeIndex.MultiUserRepSys
 				Dim myResult = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myResult.ErrorMessage) Then
-					If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, Me.ID)
+					If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
 					myResult.Result = IMethodResult.MethodResultStatus.Success
 				Else
 					myResult.Result = IMethodResult.MethodResultStatus.Failure
@@ -970,10 +971,10 @@ Public Class PackrunInvoicePackagingLine
 
 					Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 				Catch ex As Exception
-					' SqlExceptions with this ErrorCode are reported through
+					' SqlExceptions with this Number are reported through
 					' CreateForeignKeyConstraintErrorMessage. Every other exception gets the
 					' generic delete message with its own text.
-					If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+					If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					End If
 					Return New MethodResult("Error Deleting 'Packrun Invoice Packaging Line' Record: " & ex.Message, ex)

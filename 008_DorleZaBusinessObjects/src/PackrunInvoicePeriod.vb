@@ -1558,7 +1558,7 @@ Partial Public Class PackrunInvoicePeriod
                 Dim lResult As New MethodResult
                 'Package and Send the operation so its executed on the database server
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, lResult.ErrorMessage) = True Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     lResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     lResult.Result = IMethodResult.MethodResultStatus.Fail
@@ -1629,8 +1629,8 @@ Partial Public Class PackrunInvoicePeriod
             myResult = New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch e As Exception
             ' Deal with the exception if it was a violation of the foreign key constraint
-            If TypeOf e Is System.Data.SqlClient.SqlException AndAlso CType(e, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
-                ' Only a SqlException with this ErrorCode gets the foreign-key message. Every
+            If TypeOf e Is System.Data.SqlClient.SqlException AndAlso CType(e, System.Data.SqlClient.SqlException).Number = 547 Then
+                ' Only a SqlException with this Number gets the foreign-key message. Every
                 ' other exception gets the generic message with the class name.
                 Return New Torvovia.Core.MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(e.Message), e)
             Else

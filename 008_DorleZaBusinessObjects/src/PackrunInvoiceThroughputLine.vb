@@ -783,6 +783,7 @@ Partial Public Class PackrunInvoiceThroughputLine
                 Dim iValue As Integer
                 iValue = CType(unCheckedValues(i), Integer)
                 .ClearFilterParameters()
+                .Id = iValue
 
                 ' If the record is on file then delete it.
                 If RecordExists(filterArgs) Then
@@ -975,12 +976,12 @@ Partial Public Class PackrunInvoiceThroughputLine
         End If
 
         ' Desktop clients hand deletion entirely to DalvaVanProvider. The broadcast there uses
-        ' ID, while the path below uses value.
+        ' value, as does the path below.
         Select Case mSysArgs.ClientType
             Case iSystemArguments.ClientTypeIndex.WinCommFoundationClient, iSystemArguments.ClientTypeIndex.WebDesktop
                 Dim rtnVal As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rtnVal.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     rtnVal.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     rtnVal.Result = IMethodResult.MethodResultStatus.DatabaseError
@@ -1029,10 +1030,10 @@ Partial Public Class PackrunInvoiceThroughputLine
 
         Catch ex As Exception
             If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                ' A SqlException whose ErrorCode equals this value has its message passed
+                ' A SqlException whose Number equals this value has its message passed
                 ' through the foreign key constraint formatter. Every other error is returned
                 ' with its raw message.
-                If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -450,6 +450,7 @@ Imports System.ComponentModel.DataAnnotations
                     For intIndex As Integer = 0 To unCheckedValues.Length - 1
                         intUnCheckedValue = CInt(unCheckedValues(intIndex))
                         .ClearFilterParameters()
+                        .Id = intUnCheckedValue
 
                         If RecordExists(myFilterArgs) Then
                             EnforceDelete = True
@@ -605,7 +606,7 @@ Imports System.ComponentModel.DataAnnotations
             Case ISystemArguments.ClientTypeIndex.ApplicationServerClientType, ISystemArguments.ClientTypeIndex.DirectConnectionType
                 myResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     myResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     myResult.Result = IMethodResult.MethodResultStatus.Failure
@@ -640,15 +641,14 @@ Imports System.ComponentModel.DataAnnotations
                     'success - so enter audit record
                     RecordIsDeleted = True
                     DeleteRecordAudit()
-                    ' The local path broadcasts the key that was passed in. The provider path
-                    ' broadcasts ID.
+                    ' The local path broadcasts the key that was passed in, as does the provider path.
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch myException As Exception
-                    ' An SqlException with this ErrorCode is given the foreign-key message
+                    ' An SqlException with this Number is given the foreign-key message
                     ' from CreateForeignKeyConstraintErrorMessage. Every other exception gets
                     ' the generic delete message.
-                    If TypeOf myException Is SqlClient.SqlException AndAlso CType(myException, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf myException Is SqlClient.SqlException AndAlso CType(myException, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(myException.Message), myException)
                     End If
 

@@ -835,6 +835,8 @@ Public Class PackrunLabourUnit
                     For I = 0 To unCheckedValues.Length - 1
                         intUnSelectedLabourRoleId = CType(unCheckedValues.GetValue(I), Integer)
                         .ClearFilterParameters()
+                        .PackrunId("=") = intPackrunId
+                        .LabourRoleId("=") = intUnSelectedLabourRoleId
                         If RecordExists(args) Then
                             EnforceDelete = True
                             Dim methodResult As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)
@@ -1013,7 +1015,7 @@ Public Class PackrunLabourUnit
                 myResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, myResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     myResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -1061,7 +1063,7 @@ Public Class PackrunLabourUnit
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
                     ' Check if the error is due to a foreign key constraint.
-                    If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Packrun Labour Unit' Record: " & ex.Message, ex)

@@ -591,6 +591,7 @@ Public Class PackrunPackaging
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim thisId As Integer = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id("=") = thisId
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim [oR] As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -767,7 +768,7 @@ Public Class PackrunPackaging
                     Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
                     If TypeOf (ex) Is System.Data.SqlClient.SqlException Then
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then 'Foreign Key Violation
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then 'Foreign Key Violation
                             Return New Torvovia.Core.MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -525,6 +525,7 @@ Public Class PackrunPackagingMaterialUsage
           For i As Integer = 0 To unCheckedValues.Length - 1
             Dim unCheckedKey As Integer = CInt(unCheckedValues(i))
             .ClearFilterParameters()
+            .Id("=") = unCheckedKey
             If RecordExists(CType(args, IFilterArguments)) Then
               EnforceDelete = True
               Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)
@@ -653,7 +654,7 @@ Public Class PackrunPackagingMaterialUsage
         result = New MethodResult()
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
           If broadCastEvents Then
-            Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+            Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           End If
           result.Result = IMethodResult.MethodResultStatus.Success
         Else
@@ -704,7 +705,7 @@ Public Class PackrunPackagingMaterialUsage
         Catch ex As Exception
           ' A SqlException with this error code is reported through the foreign-key message from
           ' CoreApplication. Every other exception gets the generic delete message.
-          If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           End If
           Return New MethodResult("Error Deleting 'Packrun Packaging Material Usage' Record: " & ex.Message, ex)

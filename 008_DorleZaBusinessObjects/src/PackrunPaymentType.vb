@@ -471,6 +471,7 @@ Public Class PackrunPaymentType
 					For i As Integer = 0 To unCheckedValues.Length - 1
 						itemId = CInt(unCheckedValues(i))
 						.ClearFilterParameters()
+						.Id = itemId
 
 						If Me.RecordExists(filterArgs) Then
 							Me.EnforceDelete = True
@@ -648,7 +649,7 @@ Public Class PackrunPaymentType
 				With x
 					If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
 						If broadCastEvents Then
-							Broadcast(IObjectEvents.zalbeRexAction.rDelete, Me.ID)
+							Broadcast(IObjectEvents.zalbeRexAction.rDelete, value)
 						End If
 						.Result = IMethodResult.MethodResultStatus.Success
 					Else
@@ -707,7 +708,7 @@ Public Class PackrunPaymentType
 
 				Catch ex As Exception
 					If TypeOf ex Is SqlClient.SqlException Then
-						If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+						If CType(ex, SqlClient.SqlException).Number = 547 Then
 							Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 						End If
 					End If

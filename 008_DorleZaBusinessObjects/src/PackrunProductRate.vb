@@ -861,7 +861,7 @@ Public Class PackrunProductRate
             Case ISystemArguments.ClientTypeIndex.Winforms, ISystemArguments.ClientTypeIndex.Web
                 myResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, myResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     myResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     myResult.Result = IMethodResult.MethodResultStatus.[Error]
@@ -922,7 +922,7 @@ Public Class PackrunProductRate
             End If
 
         Catch ex As SqlClient.SqlException
-            If ex.ErrorCode = -2146232060 Then
+            If ex.Number = 547 Then
                 myResult = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 myResult = New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

@@ -642,6 +642,7 @@ Public Class PackrunQcLot
                     For _uncheckedCtr As Integer = 0 To unCheckedValues.Length - 1
                         Dim _uncheckedId As Integer = unCheckedValues(_uncheckedCtr)
                         .ClearFilterParameters()
+                        .Id = _uncheckedId
                         If RecordExists(_filterArgs) Then
 
                             EnforceDelete = True
@@ -824,7 +825,7 @@ Public Class PackrunQcLot
                 Dim _methodResult As MethodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, _methodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     End If
 
                     _methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful
@@ -884,9 +885,9 @@ Public Class PackrunQcLot
                     Return (New MethodResult(IMethodResult.MethodResultStatus.Successful))
 
                 Catch ex As Exception
-                    ' SqlExceptions with this ErrorCode are reported with the foreign-key
+                    ' SqlExceptions with this Number are reported with the foreign-key
                     ' constraint message. Any other failure gets the generic delete message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return (New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex))
                     Else
                         Return New MethodResult("Error Deleting 'Packrun Qc Lot' Record: " & ex.Message, ex)

@@ -523,6 +523,7 @@ Public Class PackrunQcLotMarket
             For x As Integer = 0 To unCheckedValues.Length - 1
                 Dim FamilyID As Integer = CInt(unCheckedValues(x))
                 .ClearFilterParameters()
+                .Id("=") = FamilyID
                 If RecordExists(fa) Then
                     EnforceDelete = True
                     Dim result As Torvovia.Interfaces.IMethodResult = DeleteRecordsByFilterArguments(fa, False, True)
@@ -695,7 +696,7 @@ Public Class PackrunQcLotMarket
                 Dim r As New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, r.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     r.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
@@ -748,8 +749,8 @@ Public Class PackrunQcLotMarket
             End With
         Catch ex As Exception
             If (TypeOf (ex) Is SqlClient.SqlException) AndAlso
-                    CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
-                ' ErrorCode = -2146232060  Foreign key clash
+                    CType(ex, SqlClient.SqlException).Number = 547 Then
+                ' Number = 547  Foreign key clash
                 Result = New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Result = New Torvovia.Core.MethodResult("Error Deleting 'Packrun Qc Lot Market' Record: " & ex.Message, ex)

@@ -505,6 +505,7 @@ Public Class PackrunScaleRecord
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         iId = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = iId
                         If RecordExists(sos) Then
                             EnforceDelete = True
                             Dim result As IMethodResult = DeleteRecordsByFilterArguments(sos, False, True)
@@ -673,7 +674,7 @@ Public Class PackrunScaleRecord
                     Dim methodResult As New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
                         If broadCastEvents Then
-                            Me.Broadcast(IObjectEvents.zalbeRexAction.delete, Me.ID)
+                            Me.Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                         End If
                         methodResult.Result = IMethodResult.MethodResultStatus.Success
                     Else
@@ -714,7 +715,7 @@ Public Class PackrunScaleRecord
                 End If
                 Return methodResult
             Catch ex As Exception
-                If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 Else
                     Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

@@ -444,6 +444,7 @@ Public Overrides Property ConcurTimeStamp() As Byte()
                     For n As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CType(unCheckedValues(n), Integer)
                         .ClearFilterParameters()
+                        .Id = unCheckedId
 
                         If RecordExists(f) Then
                             Me.EnforceDelete = True
@@ -602,7 +603,7 @@ Public Overrides Property ConcurTimeStamp() As Byte()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
                     ' record deleted
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -657,8 +658,8 @@ Public Overrides Property ConcurTimeStamp() As Byte()
                         ' Only a SqlException with this error code gets the foreign-key message
                         ' built by CoreApplication. Every other exception gets the general
                         ' message.
-                        Const FOREIGN_KEY_CONSTRAINT As Integer = -2146232060
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = FOREIGN_KEY_CONSTRAINT Then
+                        Const FOREIGN_KEY_CONSTRAINT As Integer = 547
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = FOREIGN_KEY_CONSTRAINT Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -813,6 +813,7 @@ Public Class PackrunSummary
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim itemID As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = itemID
                         If RecordExists(f) Then
                             EnforceDelete = True
                             Dim res As IMethodResult = DeleteRecordsByFilterArguments(f, False, True)
@@ -983,7 +984,7 @@ Public Class PackrunSummary
                 Dim res As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, res.ErrorMessage) Then
                     If broadCastEvents Then
-                        MyBase.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, Me.ID)
+                        MyBase.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     End If
                     res.Result = MethodResultStatus.ok
                 Else
@@ -1029,10 +1030,10 @@ Public Class PackrunSummary
 
                     result = New MethodResult(MethodResultStatus.ok)
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode gets its message from
+                    ' A SqlException with this Number gets its message from
                     ' CreateForeignKeyConstraintErrorMessage. Any other exception is returned
                     ' with its raw message.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Packrun Summary' Record: " & ex.Message, ex)

@@ -585,6 +585,11 @@ Public Class PackrunToGrader
             For i = 0 To unCheckedValues.Length - 1
                 Dim childValue As Integer = unCheckedValues(i)
                 .ClearFilterParameters()
+                If parentObjectTypeName IsNot Nothing AndAlso parentObjectTypeName.EndsWith(GetType(Grader).Name) Then
+                    .GraderId = parID : .PackrunId = childValue
+                Else
+                    .PackrunId = parID : .GraderId = childValue
+                End If
                 If RecordExists(filterArgs) Then
                     ' EnforceDelete is left True on this object after the loop. A later
                     ' DeleteRecord or GetDeleteFilterArguments call on the same instance also runs
@@ -793,7 +798,7 @@ Public Class PackrunToGrader
                 Dim zResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, zResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     zResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -855,7 +860,7 @@ Public Class PackrunToGrader
 
         Catch ex As Exception
 
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = &H80131904 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 ' SQL Server Constraint Violation - shared by all SQL Servers
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If

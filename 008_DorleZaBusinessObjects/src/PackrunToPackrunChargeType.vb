@@ -432,6 +432,8 @@ Imports System.Runtime.Serialization
             For intCount As Integer = 0 To unCheckedValues.Length - 1
                 Dim loc_Id As Integer = CInt(unCheckedValues(intCount))
                 .ClearFilterParameters()
+                .PackrunId = parentRecordId
+                .PackrunChargeTypeId = loc_Id
                 If RecordExists(loc_CheckedArgs) Then
                     ' EnforceDelete stays True on this instance after the loop. That changes
                     ' later DeleteRecord and delete-filter behaviour on the same object.
@@ -557,7 +559,7 @@ Imports System.Runtime.Serialization
             Case ISystemArguments.ClientTypeIndex.ClientServer, ISystemArguments.ClientTypeIndex.Web
                 Dim MRDeleteRecord As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, MRDeleteRecord.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     MRDeleteRecord.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     MRDeleteRecord.Result = IMethodResult.MethodResultStatus.NotSaved
@@ -598,7 +600,7 @@ Imports System.Runtime.Serialization
         Catch ex As Exception
             ' SQL errors with this code are turned into a foreign-key constraint message. All
             ' other errors keep their own message.
-            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Packrun To Packrun Charge Type' Record: " & ex.Message, ex)

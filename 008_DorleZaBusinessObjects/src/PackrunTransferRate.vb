@@ -598,6 +598,7 @@ Imports System.ComponentModel.DataAnnotations
                     For i = 0 To unCheckedValues.Length - 1
                         Dim fieldID As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = fieldID
                         If RecordExists(filterArgs) Then
                             'unchecked record still exists, so needs to be deleted.
                             EnforceDelete = True
@@ -787,7 +788,7 @@ Imports System.ComponentModel.DataAnnotations
                     Dim providerResult As New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.objectDeleted, Me.ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.objectDeleted, value)
                         End If
                         providerResult.Result = IMethodResult.MethodResultStatus.Success
                     Else
@@ -842,11 +843,11 @@ Imports System.ComponentModel.DataAnnotations
 
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     Catch ex As Exception
-                        ' A SqlException with this ErrorCode is reported through
+                        ' A SqlException with this Number is reported through
                         ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the
                         ' generic message below.
                         If TypeOf (ex) Is System.Data.SqlClient.SqlException _
-                        AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
 

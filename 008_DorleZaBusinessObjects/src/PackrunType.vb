@@ -512,6 +512,7 @@ Public Class PackrunType
                         Dim valueId As Integer = CType(unCheckedValues(i), Integer)
 
                         .ClearFilterParameters()
+                        .Id = valueId
 
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
@@ -692,7 +693,7 @@ Public Class PackrunType
                 Dim myResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, myResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
 
                     myResult.Result = IMethodResult.MethodResultStatus.Success
@@ -754,8 +755,8 @@ Public Class PackrunType
 
                 Catch ex As Exception
                     Dim sqlEx As SqlException = TryCast(ex, SqlException)
-                    ' Check if constraint error (ErrorCode=-2146232060) and return friendly message
-                    If sqlEx IsNot Nothing AndAlso sqlEx.ErrorCode = -2146232060 Then
+                    ' Check if constraint error (Number=547) and return friendly message
+                    If sqlEx IsNot Nothing AndAlso sqlEx.Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Packrun Type' Record: " & ex.Message, ex)

@@ -565,6 +565,7 @@ Public Class PackrunTypeProduct
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim unCheckedValue As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id = unCheckedValue
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -709,7 +710,7 @@ Public Class PackrunTypeProduct
             methodResult = New MethodResult()
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
                 If broadCastEvents Then
-                    Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                 End If
                 methodResult.Result = IMethodResult.MethodResultStatus.Success
             Else
@@ -756,17 +757,16 @@ Public Class PackrunTypeProduct
             RecordIsDeleted = True
             DeleteRecordAudit()
             If broadCastEvents Then
-                ' This path broadcasts the value passed in, while the ASP.NET path broadcasts
-                ' ID.
+                ' This path broadcasts the value passed in, as does the ASP.NET path.
                 Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
             End If
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
-            ' A SqlException with this ErrorCode gets the foreign-key constraint message.
+            ' A SqlException with this Number gets the foreign-key constraint message.
             ' Every other error gets the generic message; either way it is returned as a
             ' result, not thrown.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Packrun Type Product' Record: " & ex.Message, ex)

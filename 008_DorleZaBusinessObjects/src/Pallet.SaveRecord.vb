@@ -258,6 +258,7 @@ Partial Public Class Pallet
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedId
 
 
                         If RecordExists(PalletFilterArguments) Then
@@ -490,7 +491,7 @@ Partial Public Class Pallet
                 ' rule as the local path.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, serverMethodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     serverMethodResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -540,7 +541,7 @@ Partial Public Class Pallet
                 Catch ex As Exception
                     ' SQL errors with this code get a foreign-key style message built from
                     ' ex.Message; all other errors get a generic one.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         methodResult = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         methodResult = New MethodResult("Error Deleting 'Pallet' Record: " & ex.Message, ex)

@@ -464,6 +464,7 @@ Public Class PalletCardType
                     For counter As Integer = 0 To unCheckedValues.Length - 1
                         unCheckedValue = unCheckedValues(counter)
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedValue
                         If Me.RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             Dim mr As Torvovia.Interfaces.IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -591,7 +592,7 @@ Public Class PalletCardType
             Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.Ios
                 Dim m As New Torvovia.Core.MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, m.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Remove, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Remove, value)
                     m.Result = MethodResultStatus.Successful
                 Else
                     m.Result = MethodResultStatus.Error
@@ -627,10 +628,10 @@ Public Class PalletCardType
                     If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Remove, value)
                 Catch ex As Exception
                     If TypeOf ex Is SqlClient.SqlException Then
-                        ' A SqlException with this ErrorCode gets the foreign-key wording from
+                        ' A SqlException with this Number gets the foreign-key wording from
                         ' CoreApplication. Every other exception falls through to the generic
                         ' message.
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New Torvovia.Core.MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

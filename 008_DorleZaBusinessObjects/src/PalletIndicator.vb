@@ -569,6 +569,7 @@ Public Class PalletIndicator
 
                         ' /// assign search parameters
                         .ClearFilterParameters()
+                        .Id = itemId
 
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
@@ -756,7 +757,7 @@ Public Class PalletIndicator
                 ' /// Simply call the data layer, return the error messages collection, and define the event raised
                 Dim mr As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     mr.Result = MethodResultStatus.Successful
                 Else
                     mr.Result = MethodResultStatus.FailedCheckErrorProperty
@@ -814,10 +815,10 @@ Public Class PalletIndicator
                     Return New MethodResult(MethodResultStatus.Successful)
 
                 Catch ex As Exception
-                    ' SqlExceptions with this ErrorCode get the foreign-key wording from
+                    ' SqlExceptions with this Number get the foreign-key wording from
                     ' CoreApplication. Every other failure comes back with the raw exception
                     ' message.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Pallet Indicator' Record: " & ex.Message, ex)

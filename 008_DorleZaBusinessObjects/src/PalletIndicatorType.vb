@@ -1120,6 +1120,7 @@ Public Class PalletIndicatorType
                     For i = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = unCheckedId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete is set before the delete. It stays set on this object
                             ' afterwards.
@@ -1348,7 +1349,7 @@ Public Class PalletIndicatorType
             Case Is = ISystemArguments.ClientTypeIndex.RestClient, ISystemArguments.ClientTypeIndex.WpfClient
                 Dim methresult As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, methresult.ErrorMessage) = True Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     methresult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     methresult.Result = IMethodResult.MethodResultStatus.Failed
@@ -1397,7 +1398,7 @@ Public Class PalletIndicatorType
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

@@ -1088,6 +1088,7 @@ Imports DorleZa.Interfaces
                     For n As Integer = 0 To unCheckedValues.Length - 1
                         value = CInt(unCheckedValues(n))
                         .ClearFilterParameters()
+                        .Id("=") = value
                         If RecordExists(filterArguments) Then
 
                             '
@@ -1310,7 +1311,7 @@ Imports DorleZa.Interfaces
                 Dim bSuccess As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage)
                 If bSuccess Then
                     If broadCastEvents Then
-                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else

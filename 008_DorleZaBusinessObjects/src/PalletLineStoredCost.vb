@@ -719,6 +719,7 @@ Partial Public Class PalletLineStoredCost
                         Dim childId As Integer = CType(unCheckedValues(i), Integer)
 
                         .ClearFilterParameters()
+                        .Id = childId
 
                         If Me.RecordExists(oArgs) Then
                             ' EnforceDelete stays True on this instance after the loop. It
@@ -866,7 +867,7 @@ Partial Public Class PalletLineStoredCost
                 Dim bOK As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, oMResult.ErrorMessage)
                 If bOK Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     oMResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -914,7 +915,7 @@ Partial Public Class PalletLineStoredCost
                 Catch ex As Exception
                     ' SQL exceptions with this error code go through the foreign-key message
                     ' builder. All other exceptions report the raw message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Pallet Line Stored Cost' Record: " & ex.Message, ex)

@@ -421,6 +421,7 @@ Public Class PalletMarket
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim val As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = val
                 If RecordExists(filterArgs) Then
                     ' EnforceDelete is set on this instance and stays set after the loop returns.
                     EnforceDelete = True
@@ -562,7 +563,7 @@ Public Class PalletMarket
                 bRes = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, bRes.ErrorMessage) = True Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     bRes.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -602,7 +603,7 @@ Public Class PalletMarket
         Catch ex As System.Exception
             ' This SqlException error code is turned into the shared foreign-key message. Any
             ' other failure gets the generic delete message.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Pallet Market' Record: " & ex.Message, ex)

@@ -609,6 +609,7 @@ Partial Public Class PalletStatus
             For idx As Integer = 0 To unCheckedValues.Length - 1
                 unCheckedValue = CInt(unCheckedValues(idx))
                 .ClearFilterParameters()
+                .Id = unCheckedValue
 
                 If RecordExists(datObjects) Then
                     ' The reference table record exists. Delete it.
@@ -808,7 +809,7 @@ Partial Public Class PalletStatus
                 Dim serverResult As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, serverResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     serverResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -878,10 +879,10 @@ Partial Public Class PalletStatus
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
-            Const foreignKeyConstraintViolationNum As Integer = -2146232060 ' Delete statement conflicted with FK constraint
+            Const foreignKeyConstraintViolationNum As Integer = 547 ' Delete statement conflicted with FK constraint
             ' A matching SqlException is turned into the shared foreign-key message; any other
             ' exception keeps its own message. Both are returned, not thrown.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = foreignKeyConstraintViolationNum Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = foreignKeyConstraintViolationNum Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Pallet Status' Record: " & ex.Message, ex)

@@ -469,6 +469,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedKey As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = unCheckedKey
                         If RecordExists(CType(fArgs, IFilterArguments)) Then
                             EnforceDelete = True
                             Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(fArgs, False, True)
@@ -617,7 +618,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                 result = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -665,9 +666,9 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' SqlExceptions with this ErrorCode get the foreign-key wording from
+                    ' SqlExceptions with this Number get the foreign-key wording from
                     ' CoreApplication. Any other exception gets the generic message.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Pallet Temperature' Record: " & ex.Message, ex)

@@ -526,6 +526,8 @@ Imports System.Text
             For Item As Integer = 0 To unCheckedValues.Length - 1
                 Dim unCheckedId As Integer = unCheckedValues(Item)
                 .ClearFilterParameters()
+                .PalletId = parentPalletId
+                .PalletIndicatorId = unCheckedId
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim mr As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -664,7 +666,7 @@ Imports System.Text
                 Dim webresult As New MethodResult
                 If (mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, webresult.ErrorMessage)) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     webresult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -728,7 +730,7 @@ Imports System.Text
                 Dim sqlEx As SqlClient.SqlException = ex
                 ' This SqlException error code is turned into the foreign-key constraint
                 ' message. Any other exception gets the generic delete message below.
-                If sqlEx.ErrorCode = -2146232060 Then
+                If sqlEx.Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

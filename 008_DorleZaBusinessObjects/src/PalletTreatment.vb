@@ -560,6 +560,7 @@ Public Class PalletTreatment
                         Dim unCheckedKey As Integer = CType(unCheckedValues(iIndex), Integer)
 
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedKey
                         If Me.RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             res = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -745,7 +746,7 @@ Public Class PalletTreatment
                 delRes = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, delRes.ErrorMessage) Then
                     If broadCastEvents Then _
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     delRes.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     delRes.Result = IMethodResult.MethodResultStatus.ValidationError
@@ -815,8 +816,8 @@ Public Class PalletTreatment
                         ' Only a SqlException with this error code is reported through
                         ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the
                         ' generic message below.
-                        If CType(ex, SqlException).ErrorCode = -2146232060 Then
-                            'ErrCode	-2146232060
+                        If CType(ex, SqlException).Number = 547 Then
+                            'Number	547
                             Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 
                         End If

@@ -450,6 +450,7 @@ Imports DorleZa.Models
                For i As Integer = 0 To unCheckedValues.Length - 1
                   Dim unCheckedId As Integer = CInt(unCheckedValues(i))
                   .ClearFilterParameters()
+                  .Id("=") = unCheckedId
                   If RecordExists(objectFilter) Then
                      Me.EnforceDelete = True
                      objResult = DeleteRecordsByFilterArguments(objectFilter, False, True)
@@ -613,7 +614,7 @@ Imports DorleZa.Models
             result = New MethodResult
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                If broadCastEvents Then
-                  Me.Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, ID)
+                  Me.Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, value)
                End If
                result.Result = IMethodResult.MethodResultStatus.Success
             Else
@@ -665,9 +666,9 @@ Imports DorleZa.Models
                End If
                Return (New MethodResult(IMethodResult.MethodResultStatus.Success))   'not a programme error if record is not found
             Catch ex As Exception
-               ' A SqlException with this ErrorCode is reported through the foreign key message
+               ' A SqlException with this Number is reported through the foreign key message
                ' helper, so the user sees which reference blocks the delete.
-               If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+               If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                   Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                Else
                   Return New MethodResult("Error Deleting 'Pallet Treatment Type' Record: " & ex.Message, ex)

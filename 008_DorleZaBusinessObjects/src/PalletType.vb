@@ -1255,6 +1255,7 @@ End Function
                         idval = CType(unCheckedValues(i), Integer)
 
                         .ClearFilterParameters()
+                        .Id = idval
 
                         ' Delete the record if it exists
                         If RecordExists(filterArg) Then
@@ -1606,7 +1607,7 @@ End Function
                 ' dependency checks and the delete.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, objMethodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.DELETE, Me.ID)
+                        Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.DELETE, value)
                     End If
 
                     objMethodResult.Result = MethodResultStatus.Successful
@@ -1676,7 +1677,7 @@ End Function
                 Catch ex As Exception
                     'Give the user a meaningful error message based on the exception message or inner exception message.
                     If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso _
-                       DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                       DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         'Create a friendlier message for the user when the delete fails due to a foreign key violation.
                         Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else

@@ -694,6 +694,7 @@ Public Class PalletiseMode
                         Dim unCheckedId As Integer = CType(unCheckedValues(r), Integer)
                         ' Delete Is record exists (it may have already been deleted.)
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedId
                         If RecordExists(fa) Then
                             EnforceDelete = True
                             Dim mr As IMethodResult = DeleteRecordsByFilterArguments(fa, False, True)
@@ -908,7 +909,7 @@ Public Class PalletiseMode
                 Case ISystemArguments.ClientTypeIndex.Radcard, ISystemArguments.ClientTypeIndex.SQLClient
                     result = New MethodResult()
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteRow, ID)
+                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteRow, value)
                         result.Result = IMethodResult.MethodResultStatus.Success
                         Return result
                     Else
@@ -971,7 +972,7 @@ Public Class PalletiseMode
                     Catch ex As Exception
                         '-- Check for foreign key errors.
                         If TypeOf (ex) Is SqlClient.SqlException Then
-                            If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                            If CType(ex, SqlClient.SqlException).Number = 547 Then
                                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                             End If
                         End If

@@ -718,6 +718,7 @@ Partial Public Class PaymentAccount
                 ' AN IMPORTANT  difference for deleting, each statement between the .ClearFilterParamters and 
                 ' RecordExists(...) method must add a filter and NOT override, BUT must not call DeleteChildren()
                 ' for any non-related dependent-child records.
+                .Id() = relId
 
                 If RecordExists(filterArgs) Then
 
@@ -913,7 +914,7 @@ Partial Public Class PaymentAccount
                 ' If we are editing a record then delete it instead on the server...
                 methodResult = New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
                     methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.ServerError
@@ -929,13 +930,13 @@ Partial Public Class PaymentAccount
             methodResult = OpenRecord(value)
 
             'Check to see that the Deleted Date needs to be removed first (this means that an ENFORCED delete has been run previously). 
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (Not EnforceDelete) Then
-
-                Return (New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success))
-
-            ElseIf methodResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
+            If methodResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
 
                 Return (methodResult)
+
+            ElseIf DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (Not EnforceDelete) Then
+
+                Return (New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success))
 
             End If
 
@@ -995,10 +996,9 @@ Partial Public Class PaymentAccount
 
             ' Check to see if the delete has failed because of a foreign key constraint error...
             If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso _
-               CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+               CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
 
-                ' ...Yes ForeignKey violation first occured in .NET v2.0, other versions of .NET will 
-                ' have a different number, hhhmmmmmm.
+                ' ...Yes ForeignKey violation. 
 
                 Return (New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex))
 

@@ -552,6 +552,7 @@ Public Class PaymentAccountOperationalCost
                     For counter As Integer = 0 To unCheckedValues.Length - 1
                         Dim removeId As Integer = CInt(unCheckedValues(counter))
                         .ClearFilterParameters()
+                        .Id = removeId
                         If RecordExists(strWhereClause) Then
                             EnforceDelete = True
                             Dim rslt As IMethodResult = DeleteRecordsByFilterArguments(strWhereClause, False, True)
@@ -742,7 +743,7 @@ Public Class PaymentAccountOperationalCost
                 Dim Results As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, Results.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.DeletePermanent, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.DeletePermanent, value)
                     End If
                     Results.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -799,7 +800,7 @@ Public Class PaymentAccountOperationalCost
                     ' SqlExceptions carrying this error code are passed through
                     ' CoreApplication's foreign-key message. Any other exception returns the
                     ' generic delete error.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     strR = "Error Deleting '" & ClassNameToText & "' Record: " & ex.Message

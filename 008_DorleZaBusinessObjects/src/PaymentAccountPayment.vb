@@ -871,6 +871,7 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
                 For uncheckedIndex = 0 To unCheckedValues.Length - 1
                     Dim value As Object = CType(unCheckedValues(uncheckedIndex), Integer)
                     .ClearFilterParameters()
+                    .Id = value
                     If Me.RecordExists(valueArgs) Then
                         Me.EnforceDelete = True
                         Dim rtn As IMethodResult = Me.DeleteRecordsByFilterArguments(valueArgs, False, True)
@@ -1075,7 +1076,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
             errorResult = New MethodResult
             If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, errorResult.ErrorMessage) Then
                 If broadCastEvents Then
-                    Me.Broadcast(IObjectEvents.zalbeRexAction.rDelete, Me.ID)
+                    Me.Broadcast(IObjectEvents.zalbeRexAction.rDelete, value)
                 End If
                 errorResult.Result = IMethodResult.MethodResultStatus.OK
             Else
@@ -1131,7 +1132,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
                 End If
                 Return New MethodResult(IMethodResult.MethodResultStatus.OK)
             Catch ex As System.Exception
-                If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
                 Return New MethodResult(String.Concat("Error Deleting 'Payment Account Payment' Record: ", ex.Message), ex)

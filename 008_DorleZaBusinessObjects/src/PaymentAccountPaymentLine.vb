@@ -703,6 +703,7 @@ Public Class PaymentAccountPaymentLine
                     For i = 0 To unCheckedValues.Length - 1
                         intId = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = intId
                         If RecordExists(fa) Then
                             Me.EnforceDelete = True
                             mr = Me.DeleteRecordsByFilterArguments(fa, False, True)
@@ -854,7 +855,7 @@ Public Class PaymentAccountPaymentLine
                 Dim mr As New MethodResult
                 With mr
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mr.ErrorMessage) Then
-                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         .Result = IMethodResult.MethodResultStatus.Success
                     Else
                         .Result = IMethodResult.MethodResultStatus.Error
@@ -891,9 +892,9 @@ Public Class PaymentAccountPaymentLine
                     If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' SqlExceptions with this ErrorCode are reported through the foreign-key
+                    ' SqlExceptions with this Number are reported through the foreign-key
                     ' message helper. Any other failure gets the generic delete message.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Return New MethodResult("Error Deleting 'Payment Account Payment Line' Record: " & ex.Message, ex)
                 End Try
         End Select

@@ -737,6 +737,7 @@ Public Class PaymentAccountSubsidy
 					For i As Integer = 0 To unCheckedValues.Length - 1
 						Dim value As Integer = CInt(unCheckedValues(i))
 						.ClearFilterParameters()
+						.Id = value
 						If RecordExists(DirectCast(filterArgs, IFilterArguments)) Then
 							' EnforceDelete is set on this instance and never reset here. It
 							' stays True for later deletes made through this object, including
@@ -913,7 +914,7 @@ Public Class PaymentAccountSubsidy
 				' Client - Server
 				Dim methodResult2 As IMethodResult = New MethodResult()
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult2.ErrorMessage) Then
-					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, ID)
+					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
 					methodResult2.Result = IMethodResult.MethodResultStatus.Success
 				Else
 					methodResult2.Result = IMethodResult.MethodResultStatus.DataProviderError
@@ -964,11 +965,11 @@ Public Class PaymentAccountSubsidy
 					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
 					Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 				Catch ex As Exception
-					' A SqlException with this ErrorCode gets its message through
+					' A SqlException with this Number gets its message through
 					' CreateForeignKeyConstraintErrorMessage. Every other error gets the
 					' generic message.
 					If TypeOf (ex) Is SqlException Then
-						If DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+						If DirectCast(ex, SqlException).Number = 547 Then
 							Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 						End If
 					End If

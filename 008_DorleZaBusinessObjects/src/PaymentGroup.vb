@@ -539,6 +539,7 @@ Public Class PaymentGroup
                         Dim unCheckedValue As Integer
                         unCheckedValue = unCheckedValues(index)
                         .ClearFilterParameters()
+                        .Id = unCheckedValue
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim result As IMethodResult
@@ -718,7 +719,7 @@ Public Class PaymentGroup
             Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WebService
                 Dim result As New MethodResult
                 If (mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage)) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, value)
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     result.Result = IMethodResult.MethodResultStatus.Exception
@@ -761,7 +762,7 @@ Public Class PaymentGroup
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, value)
                     theResult = New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    If (TypeOf ex Is SqlException) AndAlso (CType(ex, SqlException).ErrorCode = &H80131904) Then
+                    If (TypeOf ex Is SqlException) AndAlso (CType(ex, SqlException).Number = 547) Then
                         theResult = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         theResult = New MethodResult("Error Deleting 'Payment Group' Record: " & ex.Message, ex)

@@ -875,6 +875,7 @@ Public Property PaymentAdviceEmailed As Boolean
 			For j As Integer = 0 To unCheckedValues.Length - 1
 				Dim uncheckedValue As Integer = unCheckedValues(j)
 				.ClearFilterParameters()
+				.Id("=") = uncheckedValue
 				' DELETE SELECTION ---------------------------------------
 				If Me.RecordExists(filterArgs) Then
 					Me.EnforceDelete = True
@@ -1061,7 +1062,7 @@ Public Property PaymentAdviceEmailed As Boolean
                    ' Wcf and Web clients delegate the delete and broadcast only when the provider
                    ' reports success.
                    If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, res.ErrorMessage) Then
-                       If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.sIsDeleted, Me.ID)
+                       If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.sIsDeleted, value)
                        res.Result = IMethodResult.MethodResultStatus.Pass
                    Else
                        res.Result = IMethodResult.MethodResultStatus.Fail
@@ -1101,7 +1102,7 @@ Public Property PaymentAdviceEmailed As Boolean
 		Catch ex As Exception
 			' A SqlException with this error code is reported through the shared foreign key
 			' message. Any other exception keeps its own text.
-			If TypeOf(ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+			If TypeOf(ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
 				Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 			Else
 				Return New MethodResult ("Error Deleting 'Payment Invoice' Record: " & ex.Message, ex)

@@ -1029,6 +1029,7 @@ Partial Public Class PaymentInvoiceCostLine
                         Dim newId As Integer
                         newId = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = newId
                         'Check database for existing record 
                         If Me.RecordExists(filterargs) Then
                             'Delete this record.
@@ -1339,7 +1340,7 @@ Partial Public Class PaymentInvoiceCostLine
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, errmsg) Then
                     remoteResult.ErrorMessage = errmsg
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                     End If
                     remoteResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -1416,10 +1417,10 @@ Partial Public Class PaymentInvoiceCostLine
 
                 Catch ex As Exception
                     If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                        ' Only a SqlException with this exact ErrorCode gets the foreign-key
+                        ' Only a SqlException with this exact Number gets the foreign-key
                         ' wording from CoreApplication. Every other exception returns the generic
                         ' message with the exception attached.
-                        If DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -463,6 +463,7 @@ Public Class PaymentInvoiceFormat
                         Dim recordId As Integer = CInt(unCheckedValues(i))
 
                         .ClearFilterParameters()
+                        .Id("=") = recordId
 
                         If RecordExists(db) Then
                             ' EnforceDelete is turned on before removing an unchecked item.
@@ -622,7 +623,7 @@ Public Class PaymentInvoiceFormat
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rcMsg2.ErrorMessage) Then
 
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.OnAfterDelete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.OnAfterDelete, value)
                     End If
                     rcMsg2.Result = MethodResultStatus.Success
 
@@ -682,7 +683,7 @@ Public Class PaymentInvoiceFormat
                     Return New MethodResult(MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then 'Sql Server "ForeignKey Violation" error
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then 'Sql Server "ForeignKey Violation" error
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Payment Invoice Format' Record: " & ex.Message, ex)

@@ -1311,6 +1311,7 @@ Public Class PaymentInvoiceLine
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim id As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = id
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays set on this object after the loop, so later
                             ' DeleteRecord calls skip the already-deleted shortcut.
@@ -1567,7 +1568,7 @@ Public Class PaymentInvoiceLine
                     Dim methodResult As IMethodResult = New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
                         If broadCastEvents Then
-                            Call Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                            Call Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                         End If
                         methodResult.Result = MethodResultStatus.Success
                     Else
@@ -1623,10 +1624,10 @@ Public Class PaymentInvoiceLine
                         End If
                         Return New MethodResult(MethodResultStatus.Success)
                     Catch ex As Exception
-                        ' A SqlException with this ErrorCode is reported through CoreApplication's
+                        ' A SqlException with this Number is reported through CoreApplication's
                         ' foreign-key message builder. Every other exception becomes a generic
                         ' delete error with the exception attached.
-                        If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         Else
                             Return New MethodResult("Error Deleting 'Payment Invoice Line' Record: " & ex.Message, ex)

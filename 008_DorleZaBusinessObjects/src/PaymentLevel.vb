@@ -759,7 +759,7 @@ Required(ErrorMessage:="Code is required")> Public Property PaymentLevelCode As 
                 Dim rc As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rc.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     rc.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -820,7 +820,7 @@ Required(ErrorMessage:="Code is required")> Public Property PaymentLevelCode As 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
                 Catch ex As Exception
-                    If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Payment Level' Record: " & ex.Message, ex)

@@ -710,6 +710,7 @@ Public Class PaymentMethod
                         ' Check if record already exists
                         Dim id As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = id
                         If RecordExists(CType(searchArgs, IFilterArguments)) Then
                             EnforceDelete = True
                             Dim methodResult As IMethodResult
@@ -988,7 +989,7 @@ Public Class PaymentMethod
             Case ISystemArguments.ClientTypeIndex.WindowsClient, ISystemArguments.ClientTypeIndex.WebClient
                 Dim myReturnValue As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myReturnValue.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     myReturnValue.Result = MethodResultStatus.Successful
                 Else
                     myReturnValue.Result = MethodResultStatus.Failed
@@ -1038,15 +1039,14 @@ Public Class PaymentMethod
                     RecordIsDeleted = True
                     DeleteRecordAudit()
 
-                    ' The local path broadcasts the passed value, while the remote path above
-                    ' broadcasts ID.
+                    ' The local path broadcasts the passed value, as does the remote path above.
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 
                     Return New MethodResult(MethodResultStatus.Successful)
 
                 Catch ex As Exception
                     If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult _
                                 (CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If

@@ -1150,6 +1150,7 @@ Public Class PaymentPool
           For i As Integer = 0 To unCheckedValues.Length - 1
             itemId = CInt(unCheckedValues(i))
             .ClearFilterParameters()
+            .Id("=") = itemId
             If Me.RecordExists(filterArgs) Then
               Me.EnforceDelete = True
               oMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -1363,7 +1364,7 @@ Public Class PaymentPool
         bOK = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mr.ErrorMessage)
 
         If bOK Then
-          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           mr.Result = IMethodResult.MethodResultStatus.Success
         Else
           mr.Result = IMethodResult.MethodResultStatus.DataProviderFailed
@@ -1407,9 +1408,9 @@ Public Class PaymentPool
           Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
-          ' A SqlException whose ErrorCode equals this value is reported with the foreign-key
+          ' A SqlException whose Number equals this value is reported with the foreign-key
           ' constraint message. Every other exception gets the generic delete message.
-          If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           End If
           Return New MethodResult(String.Format("Error Deleting 'Payment Pool' Record: {0}", ex.Message), ex)

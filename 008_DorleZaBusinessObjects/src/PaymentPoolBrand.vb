@@ -633,7 +633,7 @@ Imports DorleZa.Interfaces
                        res.Result = IMethodResult.MethodResultStatus.ValidationFailure
                    Else
                        If broadCastEvents Then
-                           Broadcast(IObjectEvents.zalbeRexAction.rDelete, ID)
+                           Broadcast(IObjectEvents.zalbeRexAction.rDelete, value)
                        End If
                        res.Result = IMethodResult.MethodResultStatus.OK
                    End If
@@ -682,7 +682,7 @@ Imports DorleZa.Interfaces
 
            Catch ex As Exception
 
-               If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+               If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                    Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                End If
 

@@ -703,6 +703,7 @@ Imports Torvovia.Interfaces
                         Dim iValue As Integer
                         iValue = unCheckedValues(iValues)
                         .ClearFilterParameters()
+                        .Id("=") = iValue
                         If RecordExists(args) Then
                             EnforceDelete = True
                             Dim result2 As IMethodResult
@@ -871,7 +872,7 @@ Imports Torvovia.Interfaces
 				' Don't need to IsNotNewTest
 				Dim result As New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.actionDelete, ID)
+					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.actionDelete, value)
 					result.Result = IMethodResult.MethodResultStatus.OK
 				Else
 					result.Result = IMethodResult.MethodResultStatus.[Error]
@@ -913,10 +914,10 @@ Imports Torvovia.Interfaces
 					Return New MethodResult(IMethodResult.MethodResultStatus.OK)
 				Catch ex As Exception
 					If TypeOf ex Is SqlException Then
-						' SqlExceptions with this ErrorCode get the message built by
+						' SqlExceptions with this Number get the message built by
 						' CoreApplication.CreateForeignKeyConstraintErrorMessage. Every other
 						' failure gets the generic text below.
-						If DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+						If DirectCast(ex, SqlException).Number = 547 Then
 							Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 						End If
 					End If

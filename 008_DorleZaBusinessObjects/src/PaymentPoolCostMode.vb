@@ -412,6 +412,7 @@ Public Class PaymentPoolCostMode
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim childTableId As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = childTableId
                 If RecordExists(filterArgs) = True Then
                     Me.EnforceDelete = True
                     Dim result As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -540,7 +541,7 @@ Public Class PaymentPoolCostMode
             Case ISystemArguments.ClientTypeIndex.UIWebService, ISystemArguments.ClientTypeIndex.UIWinForm
                 Dim saveResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, saveResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                     saveResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     saveResult.Result = IMethodResult.MethodResultStatus.Fail
@@ -589,7 +590,7 @@ Public Class PaymentPoolCostMode
                 ' A SqlException with this error code is reported through
                 ' CreateForeignKeyConstraintErrorMessage. Every other exception, SQL or not, is
                 ' reported with its raw message below.
-                If CType(e, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(e, System.Data.SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(e.Message), e)
                 End If
             End If

@@ -489,6 +489,7 @@ Public Class PaymentPoolCustomer
 					For i As Integer = 0 To unCheckedValues.Length - 1
 						Dim unCheckedId As Integer = CInt(unCheckedValues(i))
 						.ClearFilterParameters()
+						.Id = unCheckedId
 						If Me.RecordExists(filterArgs) Then
 							' EnforceDelete is left True on this instance after the loop.
 							Me.EnforceDelete = True
@@ -625,7 +626,7 @@ Public Class PaymentPoolCustomer
 				Dim methodResult As IMethodResult = New MethodResult
 				If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, methodResult.ErrorMessage) Then
 					If broadCastEvents Then
-						Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+						Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 					End If
 					methodResult.Result = IMethodResult.MethodResultStatus.Success
 				Else
@@ -682,7 +683,7 @@ Public Class PaymentPoolCustomer
 					Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
 				Catch ex As Exception
-					If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+					If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
 						' So.. foreign key constraint violation - can't delete.
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					End If

@@ -527,6 +527,7 @@ Public Class PaymentPoolGrowingRegion
 						intId = CInt(unCheckedValues(i))
 						' Remove each record where it exists.
 						.ClearFilterParameters()
+						.Id("=") = intId
 						If RecordExists(myFilterArguments) Then
 							EnforceDelete = True
 							Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(myFilterArguments, False, True)
@@ -656,7 +657,7 @@ Public Class PaymentPoolGrowingRegion
 				result = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
 					If broadCastEvents Then
-						Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+						Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 					End If
 					result.Result = IMethodResult.MethodResultStatus.Pass
 				Else
@@ -714,7 +715,7 @@ Public Class PaymentPoolGrowingRegion
 				Catch ex As Exception
 					' SQL errors that carry this error code get the foreign key constraint
 					' wording. Every other exception gets the generic delete message.
-					If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+					If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
 						Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 
 					Else

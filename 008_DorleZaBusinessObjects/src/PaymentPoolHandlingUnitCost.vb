@@ -754,6 +754,7 @@ Public Class PaymentPoolHandlingUnitCost
           For i As Integer = 0 To unCheckedValues.Length - 1
             Dim childKey As Integer = CInt(unCheckedValues(i))
             .ClearFilterParameters()
+            .Id = childKey
             If RecordExists(filterArgs) Then
               EnforceDelete = True
               Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -932,7 +933,7 @@ Public Class PaymentPoolHandlingUnitCost
         Case ISystemArguments.ClientTypeIndex.WebService, ISystemArguments.ClientTypeIndex.WcfService
           result = New MethodResult()
           If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-            If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+            If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
             result.Result = IMethodResult.MethodResultStatus.Success
           Else
             result.Result = IMethodResult.MethodResultStatus.DataProviderFailure
@@ -970,10 +971,10 @@ Public Class PaymentPoolHandlingUnitCost
             If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
           Catch ex As Exception
-            ' A SqlException with exactly this ErrorCode gets the message from
+            ' A SqlException with exactly this Number gets the message from
             ' CreateForeignKeyConstraintErrorMessage. Any other exception gets the generic delete
             ' message.
-            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
               Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Payment Pool Handling Unit Cost' Record: " & ex.Message, ex)

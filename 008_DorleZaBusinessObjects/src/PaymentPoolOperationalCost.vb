@@ -555,6 +555,7 @@ Public Class PaymentPoolOperationalCost
             For intCount As Integer = 0 To unCheckedValues.Length - 1
                 intUnCheckedValue = CInt(unCheckedValues(intCount))
                 .ClearFilterParameters()
+                .Id = intUnCheckedValue
                 If RecordExists(datFilterArgs) Then
                     ' EnforceDelete is set on this instance and is not reset afterwards, so later
                     ' deletes through the same instance are also enforced.
@@ -766,7 +767,7 @@ Public Class PaymentPoolOperationalCost
             Case ISystemArguments.ClientTypeIndex.rAppWinForms, ISystemArguments.ClientTypeIndex.rAppWebAPI
                 Dim result As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.zalbeRexDelete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.zalbeRexDelete, value)
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     result.Result = IMethodResult.MethodResultStatus.SaveUnsuccessful
@@ -821,10 +822,10 @@ Public Class PaymentPoolOperationalCost
             End With
 
         Catch ex As Exception
-            ' Only this exception type with this ErrorCode gets the message rewritten by
+            ' Only this exception type with this Number gets the message rewritten by
             ' CreateForeignKeyConstraintErrorMessage. Every other exception is wrapped with its
             ' raw message.
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = &H80131904 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 ' Foreign Key exception ... return a more user friendly error message
                 Dim strErrorMessage As String = CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message)
                 Return New MethodResult(strErrorMessage, ex)

@@ -401,6 +401,7 @@ Public Class PaymentPoolPivotOption
                     For j As Integer = 0 To unCheckedValues.Length - 1
                         Dim rowVal As Integer = unCheckedValues(j)
                         .ClearFilterParameters()
+                        .Id("=") = rowVal
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -546,7 +547,7 @@ Public Class PaymentPoolPivotOption
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(DirectCast(Me, IDataObject), value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -600,7 +601,7 @@ Public Class PaymentPoolPivotOption
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
                     If TypeOf ex Is SqlClient.SqlException Then
-                        If DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -526,6 +526,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                         Dim uncheckedid = CInt(unCheckedValues(index))
 
                         .ClearFilterParameters()
+                        .Id("=") = uncheckedid
 
                         If Me.RecordExists(filterArguments) Then
                             ' EnforceDelete stays True on this instance after the loop. Later
@@ -681,7 +682,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                 Dim result As IMethodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -746,9 +747,9 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' Only a SqlException with this ErrorCode gets the foreign-key constraint
+                    ' Only a SqlException with this Number gets the foreign-key constraint
                     ' message. Every other failure gets the generic delete message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then 'This record is already referenced
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then 'This record is already referenced
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting '" & Me.ClassNameToText & "' Record: " & ex.Message, ex)

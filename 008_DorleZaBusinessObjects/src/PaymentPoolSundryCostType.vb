@@ -886,7 +886,7 @@ Partial Public Class PaymentPoolSundryCostType
                 Dim providerResult As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                     End If
                     providerResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -902,10 +902,10 @@ Partial Public Class PaymentPoolSundryCostType
                     ' A record whose DeletedDate is already before the server date counts as
                     ' deleted, and the method returns success without running the delete
                     ' command. Only EnforceDelete forces the delete to go ahead.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
-                        Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
-                    ElseIf objResult.Result <> IMethodResult.MethodResultStatus.Successful Then
+                    If objResult.Result <> IMethodResult.MethodResultStatus.Successful Then
                         Return (objResult)
+                    ElseIf DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                        Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
                     ' True is always passed here, so on the local path warnings never stop a
                     ' delete started by DeleteRecord, whatever ignoreWarnings the caller gave.
@@ -929,7 +929,7 @@ Partial Public Class PaymentPoolSundryCostType
                     End If
                     objResult = New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then 'must hack a constant value to reference this error number
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then 'must hack a constant value to reference this error number
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     objResult = New MethodResult("Error Deleting 'Payment Pool Sundry Cost Type' Record: " & ex.Message, ex)

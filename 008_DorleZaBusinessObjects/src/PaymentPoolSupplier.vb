@@ -653,6 +653,7 @@ Public Class PaymentPoolSupplier
             For i As Integer = 0 To unCheckedValues.Length - 1
                 removedId = CType(unCheckedValues(i), Integer)
                 .ClearFilterParameters()
+                .Id = removedId
                 If Me.RecordExists(filters) Then
                     EnforceDelete = True
                     Dim result As IMethodResult = DeleteRecordsByFilterArguments(filters, False, True)
@@ -840,7 +841,7 @@ Public Class PaymentPoolSupplier
                     returnValue = New MethodResult
 
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, [value], [ignoreWarnings], EnforceDelete, returnValue.errorMessage) Then
-                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         returnValue.Result = IMethodResult.MethodResultStatus.Success
                     Else
                         returnValue.Result = IMethodResult.MethodResultStatus.ErrorClientServerCommunicationError
@@ -887,7 +888,7 @@ Public Class PaymentPoolSupplier
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             Catch ex As Exception
                 ' This check might be better moved to the base class if implemented for all classes.
-                If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
                     ' Found on : http://sqlserver2000.databases.aspfaq.com/why-do-i-get-sql-server-error-547-instead-of-error-2627.html
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 Else

@@ -845,6 +845,7 @@ Public Class PaymentPoolSupplierCostLine
             For j As Integer = 0 To unCheckedValues.Length - 1
                 Dim idPattern As Integer = CInt(unCheckedValues(j))
                 .ClearFilterParameters()
+                .Id("=") = idPattern
 
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
@@ -1074,7 +1075,7 @@ Public Class PaymentPoolSupplierCostLine
             Case ISystemArguments.ClientTypeIndex.WCFClient, ISystemArguments.ClientTypeIndex.MySqlClient
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(DirectCast(Me, IDataObject), value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     result.Result = IMethodResult.MethodResultStatus.Abort
@@ -1126,10 +1127,10 @@ Public Class PaymentPoolSupplierCostLine
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' An SqlException with this ErrorCode is reported with the foreign key
+                    ' An SqlException with this Number is reported with the foreign key
                     ' message built by CoreApplication. Every other exception keeps its own
                     ' text. Both are returned, not thrown.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Payment Pool Supplier Cost Line' Record: " & ex.Message, ex)

@@ -928,6 +928,7 @@ Public Class PaymentPoolSupplierPaymentLine
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim childKey As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = childKey
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays True after this method returns. It then
                             ' affects later DeleteRecord calls and the DeleteRecordsBy...
@@ -1154,7 +1155,7 @@ Public Class PaymentPoolSupplierPaymentLine
                     result = New MethodResult()
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         End If
                         result.Result = IMethodResult.MethodResultStatus.Success
                     Else
@@ -1209,7 +1210,7 @@ Public Class PaymentPoolSupplierPaymentLine
                         ' One specific SqlException error code is turned into the
                         ' application's foreign key message. Every other exception returns its
                         ' own message text.
-                        If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                         Return New MethodResult("Error Deleting 'Payment Pool Supplier Payment Line' Record: " & ex.Message, ex)

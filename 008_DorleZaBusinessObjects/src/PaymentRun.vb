@@ -695,6 +695,7 @@ Public Property PaymentRunNumber() As String
 		For i As Integer = 0 To unCheckedValues.Length - 1
 			Dim valueId As Integer = CType(unCheckedValues(i), Integer)
 			.ClearFilterParameters()
+			.Id = valueId
 			If RecordExists(filterArgs) Then
 				EnforceDelete = True
 				oMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -938,7 +939,7 @@ Public Property PaymentRunNumber() As String
                    Dim methodResult As New MethodResult
                    If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
                        If broadCastEvents Then
-                           Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                           Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                        End If
                        methodResult.Result = IMethodResult.MethodResultStatus.Successful
                    Else
@@ -1000,9 +1001,9 @@ Public Property PaymentRunNumber() As String
            Catch ex As System.Exception
                'Check for a Foreign Key Constraint Error
                If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                   ' Only this ErrorCode value gets the foreign key message built by
+                   ' Only this Number value gets the foreign key message built by
                    ' CoreApplication. Every other failure reports the raw message.
-                   If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                   If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                        Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                    Else
                        Return New MethodResult("Error Deleting 'Payment Run' Record: " & ex.Message, ex)

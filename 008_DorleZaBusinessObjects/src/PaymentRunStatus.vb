@@ -507,6 +507,7 @@ Public Class PaymentRunStatus
                     For i = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = unCheckedId
                         If RecordExists(filterArgs) Then
                             'If the uncheccked row exists proceed to delete them.
                             Me.EnforceDelete = True
@@ -655,7 +656,7 @@ Public Class PaymentRunStatus
                 result = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Pass
                 Else
@@ -708,7 +709,7 @@ Public Class PaymentRunStatus
             Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
 
         Catch ex As Exception
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Payment Run Status' Record: " & ex.Message, ex)

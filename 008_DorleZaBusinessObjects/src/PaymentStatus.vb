@@ -834,6 +834,7 @@ Public Overrides Property ConcurTimeStamp() As Byte()
           For i As Integer = 0 To unCheckedValues.Length - 1
             Dim unCheckedId As Integer = CInt(unCheckedValues(i))
             .ClearFilterParameters()
+            .Id = unCheckedId
             If RecordExists(filterArgs) Then
               ' delete it from the list table as is is an unchecked item which exists and needs deleting
               ' force an enforced delete of potential child records
@@ -1082,7 +1083,7 @@ Public Overrides Property ConcurTimeStamp() As Byte()
         ' EnforceDelete is passed through to the provider, and the broadcast happens only on
         ' success.
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, MyBase.EnforceDelete, mrDelete.ErrorMessage) Then
-          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           mrDelete.Result = IMethodResult.MethodResultStatus.Successful
         Else
           mrDelete.Result = IMethodResult.MethodResultStatus.Failed
@@ -1148,7 +1149,7 @@ Public Overrides Property ConcurTimeStamp() As Byte()
           End If
         Catch ex As Exception
           ' try to format a foreign key constraint error reason to a nice message
-          If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+          If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           End If
           ' Something untoward happened - return an error construct

@@ -658,6 +658,7 @@ RadPropertyKey(TABLE_NAME,
                         Dim unCheckedId As Integer = CType(unCheckedValues(intNdx), Integer)
 
                         .ClearFilterParameters()
+                        .Id = unCheckedId
 
                         If RecordExists(filterArgs) Then
                             ' Criteria used to find existing ChildId is identical to the 
@@ -943,7 +944,7 @@ RadPropertyKey(TABLE_NAME,
                     ' Notify other objects that the value has changed.
                     If broadCastEvents Then
                         ' Notify other objects that this object has been deleted
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     RequestResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -1012,7 +1013,7 @@ RadPropertyKey(TABLE_NAME,
 
                     ' The SqlException matching this error code gets the foreign-key message; any
                     ' other failure gets the generic message.
-                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Payment Terms' Record: " & ex.Message, ex)

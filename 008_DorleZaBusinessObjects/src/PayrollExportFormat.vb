@@ -496,6 +496,7 @@ Public Class PayrollExportFormat
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim selectedid = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = selectedid
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             result = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -694,7 +695,7 @@ Public Class PayrollExportFormat
                 ' deletion below. Only the broadcast is done here.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     providerResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -763,7 +764,7 @@ Public Class PayrollExportFormat
 
                 Catch ex As Exception
 
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         ' Returns directly, so a SqlException with this error code gets the
                         ' foreign-key message, while every other exception gets the generic
                         ' one.

@@ -466,6 +466,7 @@ Public Class PayrollSeason
           For i As Integer = 0 To unCheckedValues.Length - 1
             Dim unCheckedId As Integer = CInt(unCheckedValues(i))
             .ClearFilterParameters()
+            .Id("=") = unCheckedId
             If RecordExists(filterArgs) Then
               EnforceDelete = True
               Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -624,7 +625,7 @@ Public Class PayrollSeason
       Case ISystemArguments.ClientTypeIndex.WebService, ISystemArguments.ClientTypeIndex.Wcf
         methResult = New MethodResult()
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methResult.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(zalbeRexAction.Delete, ID)
+          If broadCastEvents Then Broadcast(zalbeRexAction.Delete, value)
           methResult.Result = IMethodResult.MethodResultStatus.Success
         Else
           methResult.Result = IMethodResult.MethodResultStatus.RemoteError
@@ -659,9 +660,9 @@ Public Class PayrollSeason
           If broadCastEvents Then Broadcast(zalbeRexAction.Delete, value)
           Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
-          ' SqlExceptions with this ErrorCode get the foreign-key constraint message. All other
+          ' SqlExceptions with this Number get the foreign-key constraint message. All other
           ' exceptions get the generic deletion message.
-          If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           End If
           Return New MethodResult("Error Deleting 'Payroll Season' Record: " & ex.Message, ex)

@@ -661,6 +661,7 @@ Public Class PendingPurchaseOrderLines  ' zalberex(1105)
                     For ndx = 0 To unCheckedValues.Length - 1
                         Dim childId As Integer = CInt(unCheckedValues(ndx))
                         .ClearFilterParameters()
+                        .Id("=") = childId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays True after this method returns. Later
                             ' DeleteRecord calls on this object therefore skip the DeletedDate
@@ -896,7 +897,7 @@ Public Class PendingPurchaseOrderLines  ' zalberex(1105)
                 ' FailExceptionRaised with the provider's message.
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, providerResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(zalbeRexAction.DeleteRecord, Me.ID)
+                        Me.Broadcast(zalbeRexAction.DeleteRecord, value)
                     End If
 
                     providerResult.Result = MethodResultStatus.Success
@@ -963,10 +964,10 @@ Public Class PendingPurchaseOrderLines  ' zalberex(1105)
                     Return New MethodResult(MethodResultStatus.Success)
 
                 Catch ex As System.Exception
-                    ' SqlExceptions with this ErrorCode get the foreign-key wording from
+                    ' SqlExceptions with this Number get the foreign-key wording from
                     ' CoreApplication. Every other exception, including other SqlExceptions,
                     ' gets the generic text with ex.Message appended.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Pending Purchase Order Lines' Record: " & ex.Message, ex)

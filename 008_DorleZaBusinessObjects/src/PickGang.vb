@@ -486,6 +486,7 @@ Public Class PickGang
           For i As Integer = 0 To unCheckedValues.Length - 1
             uncheckedId = CInt(unCheckedValues(i))
             .ClearFilterParameters()
+            .Id("=") = uncheckedId
             If RecordExists(fArgs) Then
               Me.EnforceDelete = True
               Dim rslt2 As IMethodResult = Me.DeleteRecordsByFilterArguments(fArgs, False, True)
@@ -634,7 +635,7 @@ Public Class PickGang
         '  the App Server.
         Dim rslt As IMethodResult = New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, rslt.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           rslt.Result = IMethodResult.MethodResultStatus.Success
         Else
           rslt.Result = IMethodResult.MethodResultStatus.DataError
@@ -680,10 +681,10 @@ Public Class PickGang
           If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
-          ' Only a SqlException with this ErrorCode is reported through the foreign-key
+          ' Only a SqlException with this Number is reported through the foreign-key
           ' constraint message. Every other error gets the generic delete message with the
           ' exception text.
-          If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           Else
             Return New MethodResult("Error Deleting 'Pick Gang' Record: " & ex.Message, ex)

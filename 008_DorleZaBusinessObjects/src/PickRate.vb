@@ -475,6 +475,7 @@ Public Class PickRate
       For j As Integer = 0 To unCheckedValues.Length - 1
         Dim unCheckedId As Integer = CType(unCheckedValues(j), Integer)
         .ClearFilterParameters()
+        .Id = unCheckedId
         '
         'Test if the record already exists
         If Not Me.RecordExists(filterArgs) Then Continue For
@@ -625,7 +626,7 @@ Public Class PickRate
       Case ISystemArguments.ClientTypeIndex.ClientLocal, ISystemArguments.ClientTypeIndex.ClientRemote
         Dim method As New MethodResult
         If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, method.ErrorMessage) Then
-          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           method.Result = IMethodResult.MethodResultStatus.Successful
         Else
           method.Result = IMethodResult.MethodResultStatus.ServerError
@@ -663,9 +664,9 @@ Public Class PickRate
       If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
       Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
     Catch ex As Exception
-      ' A SqlException with this ErrorCode is reported through the foreign-key constraint message;
+      ' A SqlException with this Number is reported through the foreign-key constraint message;
       ' every other exception gets the generic delete message.
-      If TypeOf ex Is SqlException AndAlso (CType(ex, SqlException)).ErrorCode = -2146232060 Then
+      If TypeOf ex Is SqlException AndAlso (CType(ex, SqlException)).Number = 547 Then
         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
       Else
         Return New MethodResult("Error Deleting '" & "Pick Rate" & "' Record: " & ex.Message, ex)

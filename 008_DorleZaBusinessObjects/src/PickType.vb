@@ -412,6 +412,7 @@ Public Class PickType
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim recId As Integer = unCheckedValues(i)
                 .ClearFilterParameters()
+                .Id = recId
                 If Me.RecordExists(args) = True Then
                     ' EnforceDelete stays True on this instance after the loop. Later
                     ' DeleteRecord calls on it therefore skip the already-deleted shortcut.
@@ -571,7 +572,7 @@ Public Class PickType
             Case ISystemArguments.ClientTypeIndex.RadWebServices, ISystemArguments.ClientTypeIndex.FreshPlatform
                 Dim result As New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     result.Result = IMethodResult.MethodResultStatus.FatalError
@@ -615,9 +616,9 @@ Public Class PickType
             Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.Successful)
 
         Catch ex As Exception
-            ' A SqlException with this ErrorCode gets a foreign-key message built from the
+            ' A SqlException with this Number gets a foreign-key message built from the
             ' server text. Every other error gets the generic message.
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New Torvovia.Core.MethodResult("Error Deleting 'Pick Type' Record: " & ex.Message, ex)

@@ -526,6 +526,7 @@ Public Class PickerGroup
                     For i = 0 To unCheckedValues.Length - 1
                         Dim unCheckedValue As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = unCheckedValue
                         If RecordExists(filterArguments) Then
                             EnforceDelete = True
                             deleteRecordsResult = DeleteRecordsByFilterArguments(filterArguments, False, True)
@@ -687,7 +688,7 @@ Public Class PickerGroup
 
                 result = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, DirectCast(result, MethodResult).ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     result.Result = IMethodResult.MethodResultStatus.Failed
@@ -733,7 +734,7 @@ Public Class PickerGroup
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
         Catch ex As Exception
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 ' This is referencfed as a child record in a another table.
                 Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else

@@ -1226,6 +1226,7 @@ Imports DorleZa.Utils
                 selectedId = CType(unCheckedValues(nLoopCounter), Int32)
 
                 .ClearFilterParameters()
+                .Id = selectedId
 
                 If Me.RecordExists(oFilterArgs) Then
 
@@ -1505,7 +1506,7 @@ Imports DorleZa.Utils
                 Dim oMethodResults As IMethodResult = New MethodResult
                 'Pass call to Web Service
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, oMethodResults.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     oMethodResults.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     oMethodResults.Result = IMethodResult.MethodResultStatus.Exception
@@ -1573,8 +1574,8 @@ Imports DorleZa.Utils
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch SqlEx As SqlClient.SqlException
-            'Error Code -2146232060 designates a SQL Server foreign key constraint error (Error Code 547)
-            If SqlEx.ErrorCode = -2146232060 Then
+            'Error Code 547 designates a SQL Server foreign key constraint error (Error Code 547)
+            If SqlEx.Number = 547 Then
                 Dim oMethodResult As IMethodResult = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(SqlEx.Message), SqlEx)
                 Return oMethodResult
             Else

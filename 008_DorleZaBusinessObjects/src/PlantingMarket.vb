@@ -981,7 +981,7 @@ Public Class PlantingMarket
         result = New MethodResult()
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
           If broadCastEvents Then
-            Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+            Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           End If
           result.Result = IMethodResult.MethodResultStatus.Success
         Else
@@ -1035,7 +1035,7 @@ Public Class PlantingMarket
 
           ' Failures with this error code are reported through the foreign-key message builder;
           ' any other failure gets the generic delete text.
-          If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           End If
           Return New MethodResult("Error Deleting 'Planting Market' Record: " & ex.Message, ex)
@@ -1691,6 +1691,7 @@ Public Class PlantingMarket
             Dim uncheckedId As Integer = CInt(unCheckedValues(i))
 
             .ClearFilterParameters()
+            .Id("=") = uncheckedId
 
             If RecordExists(filterArgs) Then
               ' EnforceDelete stays True on this instance after the loop. Later DeleteRecord and

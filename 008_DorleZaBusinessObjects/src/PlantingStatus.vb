@@ -540,6 +540,7 @@ Public Class PlantingStatus
                 Dim childId As Integer = CType(unCheckedValues(i), Integer)
                 'Set filters to test if record exists
                 .ClearFilterParameters()
+                .Id("=") = childId
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim deleteStatus = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -744,7 +745,7 @@ Public Class PlantingStatus
                 Dim bDeleteOK = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage)
                 If bDeleteOK Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     methodResult.Result = MethodResult.MethodResultStatus.Successful
                 Else
@@ -811,7 +812,7 @@ Public Class PlantingStatus
         Catch ex As Exception
             ' A SqlException with this error code is turned into the application's foreign-key
             ' message. Every other failure gets the generic text with the exception attached.
-            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult(String.Concat("Error Deleting 'Planting Status' Record: ", ex.Message), ex)

@@ -590,6 +590,7 @@ Public Overrides Property ConcurTimeStamp As Byte()
                     For i = 0 To unCheckedValues.Length - 1
                         Dim childId As Integer = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id("=") = childId
                         If RecordExists(objFilterArgs) = True Then
                             ' EnforceDelete stays set on this object after the loop. Later
                             ' DeleteRecord calls on the same instance therefore also bypass the
@@ -763,7 +764,7 @@ Public Overrides Property ConcurTimeStamp As Byte()
 
 				Dim result As New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 					result.Result = IMethodResult.MethodResultStatus.Success
 				Else
 					result.Result = IMethodResult.MethodResultStatus.ServerError
@@ -817,7 +818,7 @@ Public Overrides Property ConcurTimeStamp As Byte()
 
                 Catch ex As Exception
                     ' SQL Server error 547 = Foreign Key Violation Error
-                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Planting Table' Record: " & ex.Message, ex)

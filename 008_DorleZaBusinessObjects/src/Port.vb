@@ -651,6 +651,7 @@ Partial Public Class Port
                     For idx As Integer = 0 To unCheckedValues.Length - 1
                         childValue = CType(unCheckedValues(idx), Integer)
                         .ClearFilterParameters()
+                        .Id = childValue
 
 
                         If RecordExists(recArgs) Then
@@ -854,7 +855,7 @@ Partial Public Class Port
                 mr = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     mr.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -907,7 +908,7 @@ Partial Public Class Port
                 Catch ex As Exception
                     ' This SqlException error code is turned into the framework's foreign-key
                     ' constraint message. Every other exception is reported with the raw message.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Port' Record: " & ex.Message, ex)

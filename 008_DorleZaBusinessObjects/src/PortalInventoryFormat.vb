@@ -529,6 +529,7 @@ Public Class PortalInventoryFormat
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim childId As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = childId
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -670,7 +671,7 @@ Public Class PortalInventoryFormat
                 Dim serverResult As IMethodResult = New MethodResult
                 Dim rawResult As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, serverResult.ErrorMessage)
                 If rawResult Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     serverResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     serverResult.Result = IMethodResult.MethodResultStatus.FatalError
@@ -717,7 +718,7 @@ Public Class PortalInventoryFormat
         Catch ex As Exception
             ' An SqlException with this error code is reworded as a foreign-key constraint
             ' message. Any other failure is returned with the raw exception text.
-            If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult( _
                     CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If

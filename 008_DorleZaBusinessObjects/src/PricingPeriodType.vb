@@ -497,6 +497,7 @@ Public Class PricingPeriodType
             For i = 0 To unCheckedValues.Length - 1
                 childId = unCheckedValues(i)
                 .ClearFilterParameters()
+                .Id = childId
                 If RecordExists(arguments) Then
                     EnforceDelete = True
                     result = DeleteRecordsByFilterArguments(arguments, False, True)
@@ -670,7 +671,7 @@ Public Class PricingPeriodType
                     Return res
                 Else
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
 
                     res.Result = IMethodResult.MethodResultStatus.Success
@@ -727,7 +728,7 @@ Public Class PricingPeriodType
         Catch sqlEx As SqlException
             ' SQL errors with this code get the foreign-key constraint message. Every other
             ' SQL error gets the generic text with the raw message.
-            If sqlEx.ErrorCode = -2146232060 Then
+            If sqlEx.Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(sqlEx.Message), sqlEx)
             End If
             Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & sqlEx.Message, sqlEx)

@@ -634,6 +634,7 @@ Public Class Printer
 
 
                 .ClearFilterParameters()
+                .Id() = iUnChecked
 
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
@@ -837,7 +838,7 @@ Public Class Printer
                 result = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleting, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleting, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -887,10 +888,10 @@ Public Class Printer
             End If
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
-            ' A SqlException whose ErrorCode matches this value is turned into the message from
+            ' A SqlException whose Number matches this value is turned into the message from
             ' CreateForeignKeyConstraintErrorMessage. Any other failure gets the generic message
             ' below.
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Printer' Record: " & ex.Message, ex)

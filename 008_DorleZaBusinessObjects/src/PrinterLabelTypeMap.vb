@@ -486,6 +486,7 @@ Imports Torvovia.Core
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim childPrimaryKeyValue As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = childPrimaryKeyValue
                         If Me.RecordExists(args) Then
                             Me.EnforceDelete = True ' Need to set EnforceDelete argument
                             Dim deleteResult As IMethodResult = Me.DeleteRecordsByFilterArguments(args, False, True)
@@ -652,7 +653,7 @@ Imports Torvovia.Core
                 result = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteItem, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteItem, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -707,7 +708,7 @@ Imports Torvovia.Core
                     ' A SqlException with this error code is reported through the foreign-key
                     ' message builder. Every other exception is reported with a generic delete
                     ' message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Printer Label Type Map' Record: " & ex.Message, ex)

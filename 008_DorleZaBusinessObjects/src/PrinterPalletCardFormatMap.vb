@@ -601,6 +601,7 @@ Public Class PrinterPalletCardFormatMap
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim intId As Integer = CType(unCheckedValues(i), Integer)
                 .ClearFilterParameters()
+                .Id("=") = intId
                 If RecordExists(filterArgs) Then
                     ' EnforceDelete is never reset in this class, so after this loop later
                     ' DeleteRecord and GetDeleteFilterArguments calls on this instance also run as
@@ -796,7 +797,7 @@ Public Class PrinterPalletCardFormatMap
                 ' On remote clients, EnforceDelete travels with the call and the local soft-delete
                 ' check below is skipped.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, response.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.eOnDelete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.eOnDelete, value)
                     response.Result = IMethodResult.MethodResultStatus.Complete
                 Else
                     response.Result = IMethodResult.MethodResultStatus.NoCommunication
@@ -847,7 +848,7 @@ Public Class PrinterPalletCardFormatMap
             ' A SqlException with this error code gets its message reworded by CoreApplication.
             ' All other exceptions get the generic text below.
             If TypeOf ex Is SqlClient.SqlException Then
-                If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

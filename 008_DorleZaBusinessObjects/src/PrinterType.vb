@@ -695,6 +695,7 @@ Public Class PrinterType
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim iChildId As Integer = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id = iChildId
 
                         If Me.RecordExists(args) Then
                             ' EnforceDelete stays True on this object after the loop, so later
@@ -941,7 +942,7 @@ Public Class PrinterType
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
 					' Thin clients delete through DalvaVanProvider. The event is broadcast only
 					' when the provider reports success.
-					If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+					If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 					result.Result = MethodResultStatus.Successful
 				Else
 					result.Result = MethodResultStatus.Failed
@@ -1013,7 +1014,7 @@ Public Class PrinterType
 				Catch ex As Exception
 					' SQL errors with this code get the foreign key wording. Every other exception
 					' is wrapped with its message text.
-					If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = &H80131904 Then
+					If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
 						Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					Else
 						Return New MethodResult("Error Deleting 'Printer Type' Record: " & ex.Message, ex)

@@ -499,6 +499,7 @@ Public Class PrintingAreaCustomDisplayMode
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim ID As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = ID
                         If RecordExists(args) = True Then
                             MyBase.EnforceDelete = True
                             Dim r As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)
@@ -651,7 +652,7 @@ Public Class PrintingAreaCustomDisplayMode
                 r = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, (MyBase.EnforceDelete), r.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     End If
                     r.Result = IMethodResult.MethodResultStatus.Succeed
                 Else
@@ -710,10 +711,10 @@ Public Class PrintingAreaCustomDisplayMode
                     Return New MethodResult(IMethodResult.MethodResultStatus.Succeed)
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is turned into the application's
+                    ' A SqlException with this Number is turned into the application's
                     ' foreign-key message. Every other failure gets the generic text with the
                     ' exception's message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Printing Area Custom Display Mode' Record: " & ex.Message, ex)

@@ -397,6 +397,7 @@ Imports System.Text
                     For i = 0 To unCheckedValues.Length - 1
                         Dim idCurrentSelected As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id() = idCurrentSelected
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim deleteResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True) 'Delete with safeguards.
@@ -524,7 +525,7 @@ Imports System.Text
                 Dim result As Torvovia.Interfaces.IMethodResult = New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.TypeDelete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.TypeDelete, value)
                     End If
                     result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful
                 Else
@@ -569,7 +570,7 @@ Imports System.Text
                 Catch ex As Exception
                     ' A SqlException with this error code gets the shared foreign-key message. Any
                     ' other failure is reported with this class's own text and the exception.
-                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New Torvovia.Core.MethodResult("Error Deleting 'Printing Area Custom Display Mode Mapping Field Name' Record: " & ex.Message, ex)

@@ -457,6 +457,7 @@ Public Class PrintingAreaDisplayMode
                 For idx = 0 To unCheckedValues.Length - 1
                     unCheckedId = CInt(unCheckedValues(idx))
                     args.ClearFilterParameters()
+                    args.Id("=") = unCheckedId
                     If RecordExists(args) Then
                         EnforceDelete = True
                         Dim res As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)
@@ -618,7 +619,7 @@ Public Class PrintingAreaDisplayMode
                 res = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, res.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     res.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -670,10 +671,10 @@ Public Class PrintingAreaDisplayMode
                     End With
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
-                    ' Only a SqlException with this exact ErrorCode gets the foreign-key wording
+                    ' Only a SqlException with this exact Number gets the foreign-key wording
                     ' from CoreApplication. Every other failure gets the generic text with
                     ' ex.Message appended.
-                    If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Printing Area Display Mode' Record: " & ex.Message, ex)

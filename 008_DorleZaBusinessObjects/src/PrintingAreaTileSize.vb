@@ -739,6 +739,7 @@ Public Class PrintingAreaTileSize
       For i = 0 To unCheckedValues.Length - 1
         Dim unCheckedValue As Integer = CInt(unCheckedValues(i))
         .ClearFilterParameters()
+        .Id("=") = unCheckedValue
         If RecordExists(args) Then
           Me.EnforceDelete = True
           mr = DeleteRecordsByFilterArguments(args, False, True)
@@ -971,7 +972,7 @@ Public Class PrintingAreaTileSize
           methodResult.Result = CType(10, IMethodResult.MethodResultStatus)
         Else
           If broadCastEvents Then
-            Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+            Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           End If
           methodResult.Result = IMethodResult.MethodResultStatus.Successful
         End If
@@ -1042,11 +1043,11 @@ Public Class PrintingAreaTileSize
       End If
 
     Catch ex As Exception
-      ' A SqlException with this ErrorCode gets its message built by
+      ' A SqlException with this Number gets its message built by
       ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the generic message
       ' below.
       If TypeOf ex Is Global.System.Data.SqlClient.SqlException Then
-        If DirectCast(ex, Global.System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+        If DirectCast(ex, Global.System.Data.SqlClient.SqlException).Number = 547 Then
           Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
         End If
       End If

@@ -499,6 +499,7 @@ Public Class PrintingStation
       For i As Integer = 0 To unCheckedValues.Length - 1
         Dim unChkId As Integer = CType(unCheckedValues(i), Integer)
         .ClearFilterParameters()
+        .Id("=") = unChkId
         'Check if record exists
         If RecordExists(filterArgs) Then
           EnforceDelete = True
@@ -674,7 +675,7 @@ Public Class PrintingStation
         methodResult = New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) = True Then
           'Record successfully saved, execute any alerts
-          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           methodResult.Result = IMethodResult.MethodResultStatus.OK
         Else
           methodResult.Result = IMethodResult.MethodResultStatus.Failed
@@ -729,7 +730,7 @@ Public Class PrintingStation
 
     Catch ex As Exception
       If TypeOf ex Is System.Data.SqlClient.SqlException Then
-        If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+        If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
           Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
         End If
       End If

@@ -862,6 +862,7 @@ Public Class PrintingStationArea
             For i As Integer = 0 To unCheckedValues.Length - 1
                 iValue = unCheckedValues(i)
                 .ClearFilterParameters()
+                .Id = iValue
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim result = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -1028,7 +1029,7 @@ Public Class PrintingStationArea
             opResult = New MethodResult()
             If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, Me.EnforceDelete, opResult.ErrorMessage) Then
                 If broadCastEvents Then
-                    Broadcast(IObjectEvents.zalbeRexAction.delete, Me.ID)
+                    Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                 End If
                 opResult.Result = MethodResultStatus.Successful
             Else
@@ -1088,7 +1089,7 @@ Public Class PrintingStationArea
             End If
             Return New MethodResult(MethodResultStatus.Successful)
         Catch ex As Exception
-            If (TypeOf ex Is SqlException) AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+            If (TypeOf ex Is SqlException) AndAlso CType(ex, SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Printing Station Area' Record: " & ex.Message, ex)

@@ -417,6 +417,7 @@ Public Class ProcessParentType
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim currentCheckedValue As Integer = CType(unCheckedValues(i), Integer)
                 .ClearFilterParameters()
+                .Id("=") = currentCheckedValue
                 If Me.RecordExists(filterArgs) Then
                     Me.EnforceDelete = True
                     Dim outcome As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -569,7 +570,7 @@ Public Class ProcessParentType
                 With New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         End If
                         .Result = IMethodResult.MethodResultStatus.Successful
                     Else
@@ -620,10 +621,10 @@ Public Class ProcessParentType
         Catch ex As Exception
             If TypeOf ex Is SqlClient.SqlException Then
                 Dim sqlEx As SqlClient.SqlException = CType(ex, SqlClient.SqlException)
-                ' A SqlException with this ErrorCode gets its message from
+                ' A SqlException with this Number gets its message from
                 ' CreateForeignKeyConstraintErrorMessage. Every other failure gets the generic
                 ' text below.
-                If sqlEx.ErrorCode = -2146232060 Then
+                If sqlEx.Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

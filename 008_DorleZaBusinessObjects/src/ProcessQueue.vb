@@ -795,6 +795,7 @@ Imports Torvovia.Interfaces
             For idx As Integer = 0 To unCheckedValues.Length - 1
                 Dim unCheckedId As Integer = CType(unCheckedValues(idx), Integer)
                 .ClearFilterParameters()
+                .Id = unCheckedId
                 If Me.RecordExists(filterArgs) Then
                     'The record does exist so delete it
                     Me.EnforceDelete = True
@@ -983,7 +984,7 @@ Imports Torvovia.Interfaces
                 result = New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -1046,7 +1047,7 @@ Imports Torvovia.Interfaces
         Catch ex As Exception
             ' A SqlException with this error code is reported through the shared foreign-key
             ' message. Any other failure gets the generic delete text with the exception message.
-            If TypeOf (ex) Is SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf (ex) Is SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Process Queue' Record: " & ex.Message, ex)

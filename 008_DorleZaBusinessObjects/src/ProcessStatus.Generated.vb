@@ -399,6 +399,7 @@ Partial Public Class ProcessStatus
       For i As Integer = 0 To unCheckedValues.Length - 1
         Dim unCheckedId As Integer = CType(unCheckedValues(i), Integer)
         .ClearFilterParameters()
+        .Id("=") = unCheckedId
 
         If RecordExists(filterArgs) Then
           EnforceDelete = True
@@ -555,7 +556,7 @@ Partial Public Class ProcessStatus
         Dim result2 As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mResult.ErrorMessage)
         If result2 = True Then
           If broadCastEvents Then
-            Broadcast(IObjectEvents.zalbeRexAction.rDelete, Me.ID)
+            Broadcast(IObjectEvents.zalbeRexAction.rDelete, value)
           End If
           mResult.Result = IMethodResult.MethodResultStatus.Successful
         Else
@@ -601,7 +602,7 @@ Partial Public Class ProcessStatus
       Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful)
 
     Catch ex As Exception
-      If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+      If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
         Return New Torvovia.Core.MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
       Else
         Return New Torvovia.Core.MethodResult("Error Deleting 'Process Status' Record: " & ex.Message, ex)

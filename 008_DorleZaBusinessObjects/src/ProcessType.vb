@@ -539,6 +539,7 @@ Public Class ProcessType
             For index As Integer = 0 To unCheckedValues.Length - 1
                 unCheckedValue = CInt(unCheckedValues(index))
                 .ClearFilterParameters()
+                .Id = unCheckedValue
                 If RecordExists(filterArguments) = True Then
                     ' EnforceDelete stays True on this instance after the loop, so later
                     ' DeleteRecord calls on it skip the already-deleted shortcut.
@@ -742,7 +743,7 @@ Public Class ProcessType
             Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WebService
                 Dim webResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, webResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.rDelete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.rDelete, value)
                     webResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     webResult.Result = IMethodResult.MethodResultStatus.Failed
@@ -795,7 +796,7 @@ Public Class ProcessType
 
         Catch ex As Exception
             If TypeOf ex Is SqlClient.SqlException Then
-                If (DirectCast(ex, SqlClient.SqlException)).ErrorCode = -2146232060 Then
+                If (DirectCast(ex, SqlClient.SqlException)).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -305,6 +305,7 @@ Imports DorleZa.Interfaces
 					For i As Integer = 0 To unCheckedValues.Length - 1
 						Dim childKey As Integer = CInt(unCheckedValues(i))
 						.ClearFilterParameters()
+						.Id("=") = childKey
 						If RecordExists(fa) Then
 							EnforceDelete = True
 							Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(fa, False, True)
@@ -682,7 +683,7 @@ Imports DorleZa.Interfaces
 				result = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
 					If broadCastEvents Then
-						Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+						Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 					End If
 					result.Result = IMethodResult.MethodResultStatus.Success
 				Else
@@ -736,10 +737,10 @@ Imports DorleZa.Interfaces
 					Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
 				Catch ex As Exception
-					' A SqlException with this ErrorCode is turned into the foreign-key
+					' A SqlException with this Number is turned into the foreign-key
 					' constraint message. Any other exception is reported with its raw
 					' message.
-					If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+					If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					End If
 					Return New MethodResult("Error Deleting 'Produce' Record: " & ex.Message, ex)

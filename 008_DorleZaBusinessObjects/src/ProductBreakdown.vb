@@ -498,6 +498,7 @@ Public Class ProductBreakdown
                    For x = 0 To unCheckedValues.Length - 1
                        myUnCheckedValue = CInt(unCheckedValues(x)) ' do not want to perform anything in the with block which relates to the argument values passed in
                        .ClearFilterParameters()
+                       .Id("=") = myUnCheckedValue
                        If Me.RecordExists(filterArgs) Then
                            EnforceDelete = True
                            Dim oResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -648,7 +649,7 @@ End Function
            Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WCF, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WebApi
                methodResult = New Torvovia.Core.MethodResult
                If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
-                   If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                   If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                    methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK
                Else
                    methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.DataError
@@ -688,7 +689,7 @@ End Function
                        ' A SqlException with this error code is reported through the foreign key
                        ' constraint message builder. Every other exception gets the generic
                        ' delete message.
-                       If sqlEx.ErrorCode = -2146232060 Then
+                       If sqlEx.Number = 547 Then
                            Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                        End If
                    End If

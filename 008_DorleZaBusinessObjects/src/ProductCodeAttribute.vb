@@ -386,6 +386,7 @@ Public Class ProductCodeAttribute
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim idx As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = idx
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -517,7 +518,7 @@ Public Class ProductCodeAttribute
                 ' flag as a local one.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, rvo.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.rsDelete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.rsDelete, value)
                     End If
                     rvo.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -556,8 +557,8 @@ Public Class ProductCodeAttribute
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
             If TypeOf (ex) Is System.Data.SqlClient.SqlException Then
-                If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
-                    'ex.ErrorCode == -2146232060, The record cannot be deleted.
+                If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
+                    'Number 547, The record cannot be deleted.
                     Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -634,6 +634,8 @@ Public Class ProductCodeAttributeToMask
                     For i = 0 To unCheckedValues.Length - 1
                         Dim unSelectId As Integer = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .ProductCodeMaskId("=") = id
+                        .ProductCodeAttributeId("=") = unSelectId
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             Dim result = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -804,7 +806,7 @@ Public Class ProductCodeAttributeToMask
                 r = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, r.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     r.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -862,7 +864,7 @@ Public Class ProductCodeAttributeToMask
                         ' Only this one SQL error code is rewritten into the foreign-key
                         ' constraint message. Every other exception falls through to the generic
                         ' delete error.
-                        If CType(ex, SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

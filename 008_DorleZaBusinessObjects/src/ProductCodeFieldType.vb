@@ -699,6 +699,7 @@ Public Class ProductCodeFieldType
                         Dim childId As Integer = CInt(unCheckedValues(i))
 
                         .ClearFilterParameters()
+                        .Id = childId
 
                         If RecordExists(filterargs) Then
                             Me.EnforceDelete = True
@@ -907,7 +908,7 @@ Public Class ProductCodeFieldType
                 Dim resultMsg As New MethodResult
                 Dim rc As Boolean = (mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, Torvovia.Interfaces.IDataObject), value, ignoreWarnings, EnforceDelete, resultMsg.ErrorMessage))
                 If rc Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.softDELETE, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.softDELETE, value)
                     resultMsg.Result = IMethodResult.MethodResultStatus.Pass
                 Else
                     resultMsg.Result = IMethodResult.MethodResultStatus.[Error]
@@ -955,8 +956,7 @@ Public Class ProductCodeFieldType
                     'Audit Record - Only needed for hard delete
                     DeleteRecordAudit()
 
-                    ' Here the broadcast carries the value passed in; the mobile branch broadcasts
-                    ' the buffer's ID instead.
+                    ' Here, as in the mobile branch, the broadcast carries the value passed in.
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.softDELETE, value)
 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
@@ -967,7 +967,7 @@ Public Class ProductCodeFieldType
                         ' Only this SqlException error code is turned into the foreign-key
                         ' constraint message. Every other exception gets the generic delete
                         ' message, and neither audit nor broadcast runs.
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -734,6 +734,7 @@ Partial Public Class ProductCodeMask
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim nChildId As Integer = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id = nChildId
                         ' If exists then delete it.
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
@@ -920,7 +921,7 @@ Partial Public Class ProductCodeMask
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = MethodResultStatus.Success
                 Else
@@ -983,7 +984,7 @@ Partial Public Class ProductCodeMask
 
                 Catch ex As Exception
                     ' Report foreign key constraint violations with a readable message.
-                    If (TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060) Then
+                    If (TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547) Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return (New MethodResult("Error Deleting 'Product Code Mask' Record: " & ex.Message, ex))

@@ -408,6 +408,7 @@ Public Class ProductCodeProductType
                For x = 0 To unCheckedValues.Length - 1
                    Dim unCheckedValue As Integer = CInt(unCheckedValues(x))
                    .ClearFilterParameters()
+                   .Id("=") = unCheckedValue
                    If Me.RecordExists(filterArgs) = True Then
                        Me.EnforceDelete = True
                        result = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -560,7 +561,7 @@ Public Class ProductCodeProductType
 				result = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) = True Then
 					If broadCastEvents = True Then
-                           Broadcast(IObjectEvents.zalbeRexAction.DELETE, Me.ID)
+                           Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                        End If
 					result.Result = IMethodResult.MethodResultStatus.Successful
 				Else
@@ -605,7 +606,7 @@ Public Class ProductCodeProductType
 		    Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
 	    Catch ex As System.Exception
-		    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = &H80131904 Then
+		    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                    Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                End If
 		    Return New MethodResult("Error Deleting 'Product Code Product Type' Record: " & ex.Message, ex)

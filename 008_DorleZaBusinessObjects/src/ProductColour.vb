@@ -605,6 +605,7 @@ Public Class ProductColour
                     For intIndex = 0 To unCheckedValues.Length - 1
                         Dim intUncheckedId As Integer = CType(unCheckedValues(intIndex), Integer)
                         .ClearFilterParameters()
+                        .Id = intUncheckedId
 
                         If RecordExists(filterArgs) Then
                             'Delete
@@ -789,7 +790,7 @@ Public Class ProductColour
                 Dim methodResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete,
                     methodResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     methodResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     methodResult.Result = IMethodResult.MethodResultStatus.Exception
@@ -838,7 +839,7 @@ Public Class ProductColour
                 Catch ex As Exception
                     Dim SqlEx As System.Data.SqlClient.SqlException
                     SqlEx = TryCast(ex, System.Data.SqlClient.SqlException)
-                    If SqlEx IsNot Nothing AndAlso SqlEx.ErrorCode = -2146232060 Then
+                    If SqlEx IsNot Nothing AndAlso SqlEx.Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting " & "'" & ClassNameToText & "'" & " Record: " & ex.Message, ex)

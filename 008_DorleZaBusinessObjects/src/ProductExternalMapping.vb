@@ -501,6 +501,7 @@ Public Class ProductExternalMapping
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedValue As Integer = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id = unCheckedValue
 
                         If RecordExists(existsFilterARgs) Then     ' link found - so delete it
                             EnforceDelete = True        ' ensure record actually deleted
@@ -664,7 +665,7 @@ Public Class ProductExternalMapping
             Case ISystemArguments.ClientTypeIndex.OpenMobile, ISystemArguments.ClientTypeIndex.WinForm
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     result.Result = IMethodResult.MethodResultStatus.DataProviderFail
@@ -718,7 +719,7 @@ Public Class ProductExternalMapping
 
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
-            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Product External Mapping' Record: " & ex.Message, ex)

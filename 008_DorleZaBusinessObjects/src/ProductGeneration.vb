@@ -462,6 +462,7 @@ Public Class ProductGeneration
             For Indx As Integer = 0 To unCheckedValues.Length - 1
                 newId = CInt(unCheckedValues(Indx))
                 .ClearFilterParameters()
+                .Id("=") = newId
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True ' This deletes immeadiately even if the delete date has not yet arrived.
                     Dim result = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -644,7 +645,7 @@ Public Class ProductGeneration
                     Dim result As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage)
                     If result Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.eventRecordDeleted, ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.eventRecordDeleted, value)
                         End If
                         .Result = IMethodResult.MethodResultStatus.Pass
                     Else
@@ -694,9 +695,9 @@ Public Class ProductGeneration
                     Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
 
                 Catch ex As Exception
-                    ' A SqlException carrying this ErrorCode gets the foreign-key wording from
+                    ' A SqlException carrying this Number gets the foreign-key wording from
                     ' CoreApplication. Any other failure gets the generic message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Product Generation' Record: " & ex.Message, ex)

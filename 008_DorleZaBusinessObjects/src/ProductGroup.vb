@@ -499,6 +499,7 @@ Imports DorleZa.Interfaces
                         Dim keyLet As Object = CInt(unCheckedValues(i))
 
                         .ClearFilterParameters()
+                        .Id("=") = keyLet
                         If RecordExists(fa) = True Then
                             EnforceDelete = True
                             Dim mr As IMethodResult = DeleteRecordsByFilterArguments(fa, False, True) 'RaiseEvents = False, IgnoreWarnings = True
@@ -668,7 +669,7 @@ Imports DorleZa.Interfaces
         Case ISystemArguments.ClientTypeIndex.Local, ISystemArguments.ClientTypeIndex.Application
             Dim mr As IMethodResult = New MethodResult
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
-                If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                 mr.Result = IMethodResult.MethodResultStatus.Success
             Else
                 mr.Result = IMethodResult.MethodResultStatus.SavingError
@@ -711,7 +712,7 @@ Imports DorleZa.Interfaces
             Catch ex As Exception
                 ' SqlExceptions with this error code are turned into the shared foreign-key
                 ' constraint message. All other errors are reported with the raw exception text.
-                If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 Else
                     Return New MethodResult("Error Deleting 'Product Group' Record: " & ex.Message, ex)

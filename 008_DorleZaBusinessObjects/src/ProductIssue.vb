@@ -1007,6 +1007,7 @@ Public Class ProductIssue
                         idToCheck = unCheckedValues(Index)
                         'Delete any unselected checks.
                         .ClearFilterParameters()
+                        .Id("=") = idToCheck
 
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays True on this object after the loop. Later
@@ -1345,9 +1346,8 @@ Public Class ProductIssue
                 Dim success As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage)
                 If success Then
                     If broadCastEvents Then
-                        ' In this branch the broadcast carries this object's ID, which need
-                        ' not equal value. The local branch below broadcasts value.
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        ' In this branch the broadcast carries value, as does the local branch below.
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -1431,7 +1431,7 @@ Public Class ProductIssue
 
                 Catch ex As Exception
 
-                    If (TypeOf (ex) Is System.Data.SqlClient.SqlException) AndAlso (CType(ex, System.Data.SqlClient.SqlException).ErrorCode = &H80131904) Then
+                    If (TypeOf (ex) Is System.Data.SqlClient.SqlException) AndAlso (CType(ex, System.Data.SqlClient.SqlException).Number = 547) Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
 

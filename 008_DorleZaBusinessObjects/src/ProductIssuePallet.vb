@@ -902,6 +902,7 @@ Imports System.Runtime.Serialization
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim uncheckedVal As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = uncheckedVal
                         If Me.RecordExists(filterArgs) = True Then
                             EnforceDelete = True
                             Dim res As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -1093,7 +1094,7 @@ Imports System.Runtime.Serialization
                 Dim mrServerAction As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, Me.EnforceDelete, mrServerAction.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
 
                     mrServerAction.Result = IMethodResult.MethodResultStatus.Successful
@@ -1163,9 +1164,9 @@ Imports System.Runtime.Serialization
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
                 Catch ex As Exception
-                    ' Only SqlExceptions with this ErrorCode get the foreign-key wording;
+                    ' Only SqlExceptions with this Number get the foreign-key wording;
                     ' every other failure returns the raw exception message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Product Issue Pallet' Record: " & ex.Message, ex)

@@ -558,6 +558,7 @@ Imports System.Runtime.Serialization
           For i As Integer = 0 To unCheckedValues.Length - 1
             productIssueTypeId = CInt(unCheckedValues(i))
             .ClearFilterParameters()
+            .Id = productIssueTypeId
             If RecordExists(filterArgs) Then
               ' Remove record
               Me.EnforceDelete = True ' Added, to allow removal from linker
@@ -774,7 +775,7 @@ Imports System.Runtime.Serialization
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResultX.ErrorMessage) Then
 
           ' Broadcast object deleted event 
-          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 
           ' Successful - record deleted
           methodResultX.Result = MethodResult.MethodResultStatus.Pass
@@ -798,10 +799,10 @@ Imports System.Runtime.Serialization
           ' A record whose DeletedDate is before the server date counts as already deleted. In
           ' that case Pass is returned and nothing is removed, unless EnforceDelete is set. This
           ' test runs before the OpenRecord result is checked.
-          If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
-            Return New MethodResult(MethodResult.MethodResultStatus.Pass)
-          ElseIf methodResult.Result <> MethodResult.MethodResultStatus.Pass Then
+          If methodResult.Result <> MethodResult.MethodResultStatus.Pass Then
             Return methodResult
+          ElseIf DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            Return New MethodResult(MethodResult.MethodResultStatus.Pass)
           End If
 
           ' Check Delete Processing (Transactions and Warnings)
@@ -842,9 +843,9 @@ Imports System.Runtime.Serialization
 
           If TypeOf (ex) Is SqlException Then
             Dim sqlEx As SqlClient.SqlException = CType(ex, SqlException)
-            ' Only a SqlException with this ErrorCode is turned into the foreign-key message.
+            ' Only a SqlException with this Number is turned into the foreign-key message.
             ' Every other failure falls through to the generic message below.
-            If sqlEx.ErrorCode = -2146232060 Then
+            If sqlEx.Number = 547 Then
               Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
           End If

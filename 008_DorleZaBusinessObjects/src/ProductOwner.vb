@@ -680,6 +680,7 @@ Public Class ProductOwner
                     For checkedValueIndex As Integer = 0 To unCheckedValues.Length - 1
                         Dim _productOwnerId As Integer = CInt(unCheckedValues(checkedValueIndex))
                         .ClearFilterParameters()
+                        .Id = _productOwnerId
                         If RecordExists(filterArgs) Then
                             MyBase.EnforceDelete = True
                             Dim resResultReject As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -869,7 +870,7 @@ Public Class ProductOwner
                 ' EnforceDelete is passed through so the middle tier applies the same override
                 ' as the local path.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, middleTierResult.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     middleTierResult.Result = IMethodResult.MethodResultStatus.Ok
                 Else
                     middleTierResult.Result = IMethodResult.MethodResultStatus.Failed
@@ -907,7 +908,7 @@ Public Class ProductOwner
 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Ok)
                 Catch ex As Exception
-                    If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then   'Foreign key constraint violation
+                    If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then   'Foreign key constraint violation
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Product Owner' Record: " & ex.Message, ex)

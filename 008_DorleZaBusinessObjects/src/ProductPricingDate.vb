@@ -687,6 +687,7 @@ Public Class ProductPricingDate
                         Dim intValue As Integer = CInt(unCheckedValues(i))
                         ''Delete each record which you cannot find in the list above
                         .ClearFilterParameters()
+                        .Id = intValue
                         If RecordExists(datFilterArgs) Then
                             ' EnforceDelete stays True on this instance after the loop and affects
                             ' later DeleteRecord calls on it.
@@ -860,7 +861,7 @@ Public Class ProductPricingDate
                 ' from here.
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, rtnResult.ErrorMessage) = True Then
                     If broadCastEvents = True Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     rtnResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -910,7 +911,7 @@ Public Class ProductPricingDate
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch SQLExcep As SqlException
-                    If SQLExcep.ErrorCode = -2146232060 Then
+                    If SQLExcep.Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(SQLExcep.Message), SQLExcep)
                     End If
                     Return New MethodResult("Error Deleting 'Product Pricing Date' Record: " & SQLExcep.Message, SQLExcep)

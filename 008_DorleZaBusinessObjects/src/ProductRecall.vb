@@ -831,7 +831,7 @@ Public Class ProductRecall
                 result = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -880,8 +880,7 @@ Public Class ProductRecall
                     DeleteRecordAudit()
 
                     If broadCastEvents Then
-                        ' This branch broadcasts the key passed in. The provider branch above
-                        ' broadcasts this instance's ID.
+                        ' This branch broadcasts the key passed in, as does the provider branch above.
                         Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
 
@@ -891,7 +890,7 @@ Public Class ProductRecall
                 Catch ex As Exception
                     ' SQL errors carrying this error code are turned into the shared
                     ' foreign-key message. Every other exception returns its own text.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Product Recall' Record: " & ex.Message, ex)

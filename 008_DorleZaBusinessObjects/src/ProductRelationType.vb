@@ -608,6 +608,7 @@ Public Class ProductRelationType
             For x As Integer = 0 To unCheckedValues.Length - 1
                 Dim value As Integer = unCheckedValues(x)
                 .ClearFilterParameters()
+                .Id("=") = value
                 If RecordExists(filterArguments) Then
                     ' We need to DELETE
                     ' --------------
@@ -832,7 +833,7 @@ Public Class ProductRelationType
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -895,9 +896,9 @@ Public Class ProductRelationType
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
         Catch ex As Exception
             If (TypeOf ex Is SqlClient.SqlException) Then
-                ' Only SqlExceptions with this ErrorCode get the foreign-key wording. Every
+                ' Only SqlExceptions with this Number get the foreign-key wording. Every
                 ' other exception falls through to the generic delete message.
-                If (CType(ex, SqlClient.SqlException).ErrorCode = -2146232060) Then
+                If (CType(ex, SqlClient.SqlException).Number = 547) Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -1038,6 +1038,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
                         Dim checkedProductSizeId As Integer = CType(unCheckedValues(x), Integer)
                         .ClearFilterParameters()
+                        .Id = checkedProductSizeId
 
                         If RecordExists(filterArgs) Then
 
@@ -1340,7 +1341,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                     ' enforced-delete setting.
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         End If
 
                         .Result = IMethodResult.MethodResultStatus.Success
@@ -1419,10 +1420,10 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                 Catch ex As Exception
 
                     If TypeOf ex Is SqlClient.SqlException Then
-                        ' A SqlException with this ErrorCode gets its message reworded by
+                        ' A SqlException with this Number gets its message reworded by
                         ' CreateForeignKeyConstraintErrorMessage. Any other exception falls
                         ' through to the generic message below.
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -478,6 +478,7 @@ Public Class ProductStatus : Inherits BaseBusinessClass
             For i As Integer = 0 To unCheckedValues.Length - 1
                 intVal = CType(unCheckedValues(i), Integer)
                 .ClearFilterParameters()
+                .Id = intVal
                 If Me.RecordExists(filterArgs) Then
                     Me.EnforceDelete = True
                     Dim res = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -624,7 +625,7 @@ Public Class ProductStatus : Inherits BaseBusinessClass
                 Dim res As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, res.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, value)
                     End If
                     res.Result = IMethodResult.MethodResultStatus.Ok
                 Else
@@ -680,7 +681,7 @@ Public Class ProductStatus : Inherits BaseBusinessClass
 
         Catch ex As Exception
             'handle the foreign key constraint
-            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 
             'general result if there is no foreign key constraint error
             Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

@@ -814,6 +814,11 @@ Partial Public Class ProductToCustomer
             For index As Integer = 0 To unCheckedValues.Length - 1
                 Dim currentId As Integer = CInt(unCheckedValues(index))
                 .ClearFilterParameters()
+                If parentObjectTypeName IsNot Nothing AndAlso parentObjectTypeName.EndsWith(GetType(Customer).Name) Then
+                    .CustomerId("=") = iParentId : .ProductId("=") = currentId
+                Else
+                    .ProductId("=") = iParentId : .CustomerId("=") = currentId
+                End If
                 If Me.RecordExists(filterArgs) Then
                     Me.EnforceDelete = True
                     returnValue = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -1034,7 +1039,7 @@ Partial Public Class ProductToCustomer
             With deleteResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, .ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     .Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -1086,7 +1091,7 @@ Partial Public Class ProductToCustomer
 
         Catch ex As Exception
 
-            ' Only a SqlException with the one ErrorCode tested below gets the constraint
+            ' Only a SqlException with the one Number tested below gets the constraint
             ' message from CoreApplication. Every other exception, SQL or not, falls through
             ' to the generic message.
             Dim message As String
@@ -1094,7 +1099,7 @@ Partial Public Class ProductToCustomer
             ' Check to see if the exception is thrown from a sql exception
             If TypeOf ex Is SqlClient.SqlException Then
                 ' Check if the error is a CONSTRAINT error.
-                If DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If DirectCast(ex, SqlClient.SqlException).Number = 547 Then
 
                     ' Create a custom error message for the user
                     message = CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message)

@@ -484,6 +484,8 @@ Public Class ProductToIdentifyingTag
           For iIndex As Integer = 0 To unCheckedValues.Length - 1
             Dim value As Integer = CInt(unCheckedValues(iIndex))
             .ClearFilterParameters()
+            .ProductId() = parentIdValue
+            .IdentifyingTagId() = value
             If RecordExists(oFilterArgs) Then
               EnforceDelete = True
               result1 = DeleteRecordsByFilterArguments(oFilterArgs, False, True)
@@ -632,7 +634,7 @@ Public Class ProductToIdentifyingTag
         Dim providerResult As IMethodResult = New MethodResult()
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
           If broadCastEvents Then
-            Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+            Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           End If
           providerResult.Result = IMethodResult.MethodResultStatus.Successful
         Else
@@ -678,9 +680,9 @@ Public Class ProductToIdentifyingTag
           End If
           Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
         Catch ex As Exception
-          ' SqlExceptions with this ErrorCode are reported using the foreign-key constraint
+          ' SqlExceptions with this Number are reported using the foreign-key constraint
           ' message. Every other failure gets the generic delete message.
-          If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           Else
             Return New MethodResult("Error Deleting 'Product To Identifying Tag' Record: " & ex.Message, ex)

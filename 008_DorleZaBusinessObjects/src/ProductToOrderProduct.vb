@@ -629,6 +629,8 @@ Public Class ProductToOrderProduct
        For i As Integer = 0 To CInt(unCheckedValues.Length - 1)
          Dim id As Integer = CInt(unCheckedValues(i))
          .ClearFilterParameters()
+         .ProductId = intParentId
+         .OrderProductId = id
          If RecordExists(args) = True Then
            EnforceDelete = True
            Dim r As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)
@@ -869,7 +871,7 @@ Public Class ProductToOrderProduct
        ' Client installations delegate the delete, passing EnforceDelete so the remote side
        ' follows the same rule.
        If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) = True Then
-         If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+         If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
          mr.Result = IMethodResult.MethodResultStatus.OK
        Else
          mr.Result = IMethodResult.MethodResultStatus.Abort
@@ -926,9 +928,9 @@ Public Class ProductToOrderProduct
      Catch ex As Exception
        Dim exSql As SqlException
        If TypeOf ex Is SqlException Then exSql = CType(ex, SqlException)
-       ' A SqlException with this ErrorCode is reported through the foreign-key constraint
+       ' A SqlException with this Number is reported through the foreign-key constraint
        ' message builder. Every other failure gets the generic message.
-       If TypeOf ex Is SqlException AndAlso exSql.ErrorCode = -2146232060 Then
+       If TypeOf ex Is SqlException AndAlso exSql.Number = 547 Then
          Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
        End If
        Return New MethodResult("Error Deleting 'Product To Order Product' Record: " & ex.Message, ex)

@@ -663,6 +663,8 @@ Public Class ProductToPalletTypeFacilityToMaterialSet
                     For i = 0 To unCheckedValues.Length - 1
                         checkedId = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .ProductToPalletTypeId() = Id
+                        .FacilityId() = checkedId
                         If RecordExists(filterArgs) Then
 
                             '' Delete it
@@ -871,7 +873,7 @@ Public Class ProductToPalletTypeFacilityToMaterialSet
                 Else
                     If broadCastEvents Then
                         '' Notify all the controls
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                     Return result
@@ -925,9 +927,9 @@ Public Class ProductToPalletTypeFacilityToMaterialSet
 
                 Catch ex As System.Data.SqlClient.SqlException
 
-                    ' Only a SqlException with this ErrorCode is reported with the foreign-key
+                    ' Only a SqlException with this Number is reported with the foreign-key
                     ' message. Any other SqlException gets the generic text below.
-                    If ex.ErrorCode = -2146232060 Then
+                    If ex.Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Product To Pallet Type Facility To Material Set' Record: " & ex.Message, ex)

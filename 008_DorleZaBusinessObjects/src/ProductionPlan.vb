@@ -773,6 +773,7 @@ Public Class ProductionPlan
             For i = 0 To unCheckedValues.Length - 1
                 Dim itemId = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = itemId
                 If RecordExists(f) Then
                     EnforceDelete = True
                     Dim result As IMethodResult = DeleteRecordsByFilterArguments(f, False, True)
@@ -961,7 +962,7 @@ Public Class ProductionPlan
                 oMethRes = New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, oMethRes.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
 
                     oMethRes.Result = IMethodResult.MethodResultStatus.Succeeded
@@ -1026,7 +1027,7 @@ Public Class ProductionPlan
         Catch ex As Exception
             Dim sqlEx As SqlClient.SqlException = TryCast(ex, SqlClient.SqlException)
             'Check to see if error was due to a failed delete constraint.
-            If (sqlEx IsNot Nothing AndAlso sqlEx.ErrorCode = -2146232060) Then
+            If (sqlEx IsNot Nothing AndAlso sqlEx.Number = 547) Then
                 oMethRes = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 oMethRes = New MethodResult("Error Deleting 'Production Plan' Record: " & ex.Message, ex)

@@ -1199,10 +1199,10 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
   Select Case mSysArgs.ClientType
     Case ISystemArguments.ClientTypeIndex.Service, ISystemArguments.ClientTypeIndex.WinServer
       Dim saveResult As IMethodResult = New MethodResult()
-      ' The Service path passes EnforceDelete through to the provider and broadcasts ID, while
-      ' the local path broadcasts the value that was passed in.
+      ' The Service path passes EnforceDelete through to the provider and, like the local
+      ' path, broadcasts the value that was passed in.
       If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, enforceDelete, saveResult.ErrorMessage) Then
-        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
         saveResult.Result = IMethodResult.MethodResultStatus.Success
       Else
         saveResult.Result = IMethodResult.MethodResultStatus.Error
@@ -1262,7 +1262,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
         ' message. Every other failure gets the generic message below with the exception
         ' attached.
         If TypeOf ex Is SqlClient.SqlException Then
-          If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+          If CType(ex, SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           End If
         End If

@@ -769,6 +769,7 @@ Partial Public Class ProductionPlanTemplate
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim newObjectID As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = newObjectID
                         If Me.RecordExists(filterArgs) = True Then
                             ' Delete item
                             Me.EnforceDelete = True
@@ -997,7 +998,7 @@ Partial Public Class ProductionPlanTemplate
                 WCFResult = New Torvovia.Core.MethodResult
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, WCFResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     WCFResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     WCFResult.Result = IMethodResult.MethodResultStatus.ServiceOffline
@@ -1040,7 +1041,7 @@ Partial Public Class ProductionPlanTemplate
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return (New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex))
                     End If
                     Return (New MethodResult("Error Deleting 'Production Plan Template' Record: " & ex.Message, ex))

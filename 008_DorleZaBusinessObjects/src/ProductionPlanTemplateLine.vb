@@ -517,6 +517,7 @@ Public Class ProductionPlanTemplateLine : Inherits BaseBusinessClass
                     For idx As Integer = 0 To unCheckedValues.Length - 1
                         Dim intChildId As Integer = unCheckedValues(idx)
                         .ClearFilterParameters()
+                        .Id("=") = intChildId
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             Dim methodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -679,7 +680,7 @@ Public Class ProductionPlanTemplateLine : Inherits BaseBusinessClass
                 methodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, methodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     methodResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -736,7 +737,7 @@ Public Class ProductionPlanTemplateLine : Inherits BaseBusinessClass
 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
 

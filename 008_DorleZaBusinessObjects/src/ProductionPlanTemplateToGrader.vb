@@ -674,6 +674,8 @@ Public Class ProductionPlanTemplateToGrader
                 Dim value As Integer = unCheckedValues(i)
                 'See if record exists
                 args.ClearFilterParameters()
+                args.ProductionPlanTemplateId("=") = deleteForeignKeyValue
+                args.GraderId("=") = value
                 'If record does exists then delete it
                 If RecordExists(args) = True Then
                     ' EnforceDelete is not reset afterwards, so later DeleteRecord and
@@ -852,7 +854,7 @@ Public Class ProductionPlanTemplateToGrader
                 Dim tm As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, tm.ErrorMessage) Then
                     If broadCastEvents = True Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     tm.Result = IMethodResult.MethodResultStatus.OK
                 Else
@@ -916,10 +918,10 @@ Public Class ProductionPlanTemplateToGrader
             Return New MethodResult(IMethodResult.MethodResultStatus.OK)
 
         Catch ee As Exception
-            ' SqlExceptions with this ErrorCode get their message from
+            ' SqlExceptions with this Number get their message from
             ' CreateForeignKeyConstraintErrorMessage. Any other exception is wrapped with the
             ' generic delete text.
-            If TypeOf ee Is SqlClient.SqlException AndAlso DirectCast(ee, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ee Is SqlClient.SqlException AndAlso DirectCast(ee, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ee.Message), ee)
             End If
             Return New MethodResult("Error Deleting 'Production Plan Template To Grader' Record: " & ee.Message, ee)

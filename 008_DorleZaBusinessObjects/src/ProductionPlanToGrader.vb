@@ -469,6 +469,8 @@ Public Class ProductionPlanToGrader
                     For i = 0 To unCheckedValues.Length - 1
                         itemId = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .ProductionPlanId("=") = CInt(parentId)
+                        .GraderId("=") = itemId
                         If RecordExists(fa) Then
                             ' EnforceDelete stays True on this instance after the loop and
                             ' affects later deletes made through it.
@@ -608,9 +610,8 @@ Public Class ProductionPlanToGrader
                     result = New Torvovia.Core.MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
                         If broadCastEvents Then
-                            ' This path broadcasts Me.ID, the id held by this instance, which
-                            ' is not necessarily value.
-                            Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.DELETE, Me.ID)
+                            ' This path broadcasts value, the id that was passed in.
+                            Me.Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.DELETE, value)
                         End If
                         result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                     Else
@@ -665,10 +666,10 @@ Public Class ProductionPlanToGrader
                         Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
                     Catch ex As Exception
                         If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                            ' SqlExceptions with this ErrorCode get their message rewritten by
+                            ' SqlExceptions with this Number get their message rewritten by
                             ' CreateForeignKeyConstraintErrorMessage. Every other exception,
                             ' including other SQL errors, gets the generic delete message.
-                            If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                            If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                                 Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                             End If
                         End If

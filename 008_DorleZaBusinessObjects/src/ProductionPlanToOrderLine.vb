@@ -317,6 +317,8 @@ Public Class ProductionPlanToOrderLine
             For i = 0 To unCheckedValues.Length - 1
                 deletedId = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .ProductionPlanId() = searchId
+                .OrderLineId() = deletedId
                 If Me.RecordExists(filterArgs) Then
                     Me.EnforceDelete = True
                     Dim result = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -473,7 +475,7 @@ Public Class ProductionPlanToOrderLine
                 callResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, callResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.DELETE, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                     End If
                     callResult.Result = IMethodResult.MethodResultStatus.OK
                 Else
@@ -516,7 +518,7 @@ Public Class ProductionPlanToOrderLine
                     ' failure, SQL or not, gets the generic text.
                     If TypeOf e Is SqlClient.SqlException Then
                         'Foreign Key Constrains in ERROR
-                        If CType(e, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(e, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(e.Message), e)
                         End If
                     End If

@@ -654,6 +654,7 @@ Public Overrides Property ConcurTimeStamp() As Byte()
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id = unCheckedId
                         If RecordExists(fea) Then
                             EnforceDelete = True
                             Dim deleteResult As IMethodResult = Me.DeleteRecordsByFilterArguments(fea, False, True)
@@ -831,7 +832,7 @@ Public Overrides Property ConcurTimeStamp() As Byte()
             Case ISystemArguments.ClientTypeIndex.BrowserServer, ISystemArguments.ClientTypeIndex.PDA
                 Dim mrResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mrResult.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.AfterDelete, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.AfterDelete, value)
                     mrResult.Result = IMethodResult.MethodResultStatus.SuccessWithResult
                 Else
                     mrResult.Result = IMethodResult.MethodResultStatus.FailedDueToFailureOfADependentProcess
@@ -885,7 +886,7 @@ Public Overrides Property ConcurTimeStamp() As Byte()
                     End With
 
                 Catch ex As System.Exception
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         ' SQL Server Error - DELETE statement conflicted with REFERENCE constraint.
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else

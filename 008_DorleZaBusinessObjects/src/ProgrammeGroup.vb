@@ -554,6 +554,7 @@ Public Class ProgrammeGroup
             For index = 0 To unCheckedValues.Length - 1
                 Dim id2 As Integer = CInt(unCheckedValues(index))
                 .ClearFilterParameters()
+                .Id("=") = id2
                 If Me.RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -729,7 +730,7 @@ Public Class ProgrammeGroup
                 outcome = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, outcome.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.delete, ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                     End If
                     outcome.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -781,10 +782,10 @@ Public Class ProgrammeGroup
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
         Catch ex As Exception
-            ' This SqlException ErrorCode is turned into the foreign-key constraint message. Other
+            ' This SqlException Number is turned into the foreign-key constraint message. Other
             ' SQL errors get the generic text with ex.Message appended.
             If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
                 Return New MethodResult("Error Deleting 'Programme Group' Record: " & ex.Message, ex)

@@ -479,6 +479,7 @@ Partial	 Public Class Promotion
                     For intIdx = 0 To CInt(unCheckedValues.Length - 1)
                         Dim iId As Integer = unCheckedValues(intIdx)
                         .ClearFilterParameters()
+                        .Id("=") = iId
                         If RecordExists(args) = True Then
                             Me.EnforceDelete = True
                             Dim oResult As Torvovia.Interfaces.IMethodResult = DeleteRecordsByFilterArguments(args, False, True)
@@ -677,7 +678,7 @@ Partial	 Public Class Promotion
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
                     ' On remote clients the provider receives ignoreWarnings and EnforceDelete and
                     ' carries out the whole delete.
-                    If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Removed, ID)
+                    If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.Removed, value)
                     methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
                     methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Failure_Saving
@@ -741,11 +742,11 @@ Partial	 Public Class Promotion
 
                 Catch ex As Exception
 
-                    ' A SqlException with this ErrorCode is turned into the message from
+                    ' A SqlException with this Number is turned into the message from
                     ' CreateForeignKeyConstraintErrorMessage. Any other exception gets the generic
                     ' text with ex.Message appended.
                     If TypeOf (ex) Is SqlClient.SqlException Then
-                        If DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

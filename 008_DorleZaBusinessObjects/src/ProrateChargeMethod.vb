@@ -587,6 +587,7 @@ Public Class ProrateChargeMethod
             For pointer As Integer = 0 To unCheckedValues.Length - 1
                 value = unCheckedValues(pointer)
                 .ClearFilterParameters()
+                .Id = value
                 If RecordExists(args) = True Then
                     EnforceDelete = True
                     Dim result As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)
@@ -769,7 +770,7 @@ Public Class ProrateChargeMethod
             Case ISystemArguments.ClientTypeIndex.ThickClient, ISystemArguments.ClientTypeIndex.ThinClient
                 Dim methodResult2 As MethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult2.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     methodResult2.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     methodResult2.Result = IMethodResult.MethodResultStatus.NotImplemented
@@ -816,10 +817,10 @@ Public Class ProrateChargeMethod
         Catch ex As Exception
             If TypeOf (ex) Is SqlClient.SqlException Then
                 Dim sqlEx As SqlClient.SqlException = CType(ex, SqlClient.SqlException)
-                ' An exception with this ErrorCode gets its message built by
+                ' An exception with this Number gets its message built by
                 ' CreateForeignKeyConstraintErrorMessage. Any other exception falls through to
                 ' the generic message below.
-                If sqlEx.ErrorCode = -2146232060 Then
+                If sqlEx.Number = 547 Then
                     'This error can only be shown to the user in english so don't bother loading the text from the database.
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If

@@ -1032,6 +1032,7 @@ Public Class PurchaseOrder
                         Dim unCheckedId As Integer = CInt(unCheckedValues(i))
 
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedId
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim res As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -1274,7 +1275,7 @@ Public Class PurchaseOrder
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     methodResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -1338,10 +1339,10 @@ Public Class PurchaseOrder
 
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     Catch ex As Exception
-                        ' Only a SqlException carrying this ErrorCode gets the foreign-key
+                        ' Only a SqlException carrying this Number gets the foreign-key
                         ' constraint wording. Any other failure is reported with the generic
                         ' delete message.
-                        If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         Else
                             Return New MethodResult(String.Concat("Error Deleting '", ClassNameToText, "' Record: ", ex.Message), ex)

@@ -596,6 +596,7 @@ Public Class PurchaseOrderGroup
       For memberIndex As Integer = 0 To unCheckedValues.Length - 1
         memberId = CInt(unCheckedValues(memberIndex))
         .ClearFilterParameters()
+        .Id("=") = memberId
 
         If RecordExists(filterargs) = True Then
           EnforceDelete = True
@@ -761,7 +762,7 @@ Public Class PurchaseOrderGroup
       Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WebService
         memMethodResult = New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, memMethodResult.ErrorMessage) = True Then
-          If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.DeleteData, ID)
+          If broadCastEvents = True Then Broadcast(IObjectEvents.zalbeRexAction.DeleteData, value)
           memMethodResult.Result = IMethodResult.MethodResultStatus.Passed
         Else
           memMethodResult.Result = IMethodResult.MethodResultStatus.Failed
@@ -809,10 +810,10 @@ Public Class PurchaseOrderGroup
       memMethodResult = New MethodResult(IMethodResult.MethodResultStatus.Passed)
 
     Catch ex As Exception
-      ' SqlExceptions with this ErrorCode are reported through
+      ' SqlExceptions with this Number are reported through
       ' CreateForeignKeyConstraintErrorMessage. All other exceptions get the generic message
       ' below.
-      If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = CInt(&H80131904) Then
+      If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
       End If
 

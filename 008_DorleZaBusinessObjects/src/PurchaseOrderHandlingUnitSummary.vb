@@ -495,6 +495,7 @@ Public Class PurchaseOrderHandlingUnitSummary : Inherits BaseBusinessClass
 			Dim uncheckedId As Integer = CInt(unCheckedValues(i))
 			With fa
 				.ClearFilterParameters()
+				.Id("=") = uncheckedId
 				If RecordExists(fa) Then
 					' EnforceDelete is set on this instance and stays set after this method
 					' returns.
@@ -643,7 +644,7 @@ Public Class PurchaseOrderHandlingUnitSummary : Inherits BaseBusinessClass
 					deleteResult.Result = IMethodResult.MethodResultStatus.BusinessException
 				Else
 					If broadCastEvents Then
-						Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+						Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 					End If
 					deleteResult.Result = IMethodResult.MethodResultStatus.Success
 				End If
@@ -695,7 +696,7 @@ Public Class PurchaseOrderHandlingUnitSummary : Inherits BaseBusinessClass
         Catch ex As Exception
             ' A SqlException with this error code gets its message from the foreign-key constraint
             ' message builder. Every other exception gets a generic delete message.
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Purchase Order Handling Unit Summary' Record: " & ex.Message, ex)

@@ -620,6 +620,7 @@ Public Class PurchaseOrderImportFile
                     For ctr As Integer = 0 To unCheckedValues.Length - 1
                         param = CInt(unCheckedValues(ctr)) 'optionalArgument "field name" of child field to be filtered
                         .ClearFilterParameters()
+                        .Id("=") = param
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             result = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -812,7 +813,7 @@ Public Class PurchaseOrderImportFile
                 Dim retResult = New MethodResult
                 With retResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, .ErrorMessage) Then
-                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         retResult.Result = MethodResultStatus.Success
                     Else
                         retResult.Result = MethodResultStatus.ServiceFailure
@@ -853,7 +854,7 @@ Public Class PurchaseOrderImportFile
                     Return New MethodResult(MethodResultStatus.Success)
                 Catch ex As Exception
                     If TypeOf (ex) Is SqlClient.SqlException Then
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -456,6 +456,7 @@ Public Class PurchaseOrderImportType
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim val As Integer = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id("=") = val
 
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
@@ -631,7 +632,7 @@ Public Class PurchaseOrderImportType
                 With clientResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, .ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         End If
                         .Result = IMethodResult.MethodResultStatus.Success
                     Else
@@ -688,7 +689,7 @@ Public Class PurchaseOrderImportType
             End With
 
         Catch ex As Exception
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
 

@@ -910,6 +910,7 @@ Public Class PurchaseOrderLine
 					For i As Integer = 0 To unCheckedValues.Length - 1
 						UnChecked_value = CInt(unCheckedValues(i))
 						.ClearFilterParameters()
+						.Id = UnChecked_value
 						If RecordExists(filterArgs) Then
 							EnforceDelete = True
 							Dim result = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -1092,7 +1093,7 @@ Public Class PurchaseOrderLine
 				result = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, result.ErrorMessage) = True Then
 					' SUCCESS
-					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, ID)
+					If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
 					result.Result = IMethodResult.MethodResultStatus.OK
 				Else
 					result.Result = IMethodResult.MethodResultStatus.Failure
@@ -1130,7 +1131,7 @@ Public Class PurchaseOrderLine
 					Return New MethodResult(IMethodResult.MethodResultStatus.OK)
 				Catch ex As Exception
 					If TypeOf (ex) Is SqlClient.SqlException Then
-						If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+						If CType(ex, SqlClient.SqlException).Number = 547 Then
 							' Foreign Key constraint has been violated
 							Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 						End If

@@ -654,6 +654,7 @@ Public Class PurchaseOrderPalletSummary
           For intIndex = 0 To CInt(unCheckedValues.Length - 1)
             myId = CInt(unCheckedValues(intIndex))
             .ClearFilterParameters()
+            .Id = myId
             If RecordExists(filterx) = True Then
               ' EnforceDelete stays True on this instance after the loop, so later deletes through
               ' the same object are enforced as well.
@@ -807,7 +808,7 @@ Public Class PurchaseOrderPalletSummary
         ' ignoreWarnings.
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, newresult.ErrorMessage) = True Then
           If broadCastEvents = True Then
-            Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+            Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           End If
           newresult.Result = IMethodResult.MethodResultStatus.Success
         Else
@@ -857,7 +858,7 @@ Public Class PurchaseOrderPalletSummary
       Catch ex As SqlClient.SqlException
         ' This SqlException error code is reported through the shared foreign-key constraint
         ' message. Any other SqlException gets the generic delete text.
-        If ex.ErrorCode = -2146232060 Then
+        If ex.Number = 547 Then
           Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
         Else
           Return New MethodResult("Error Deleting 'Purchase Order Pallet Summary' Record: " & ex.Message, ex)

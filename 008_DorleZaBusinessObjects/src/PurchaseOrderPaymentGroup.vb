@@ -534,6 +534,7 @@ Public Class PurchaseOrderPaymentGroup
             For intIndex As Integer = 0 To unCheckedValues.Length - 1
                 Dim iValue As Integer = CInt(unCheckedValues(intIndex))
                 .ClearFilterParameters()
+                .Id = iValue
 
                 If RecordExists(filterArgs) = True Then
                     Me.EnforceDelete = True
@@ -734,7 +735,7 @@ Public Class PurchaseOrderPaymentGroup
                 Dim funcResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, funcResult.ErrorMessage) = True Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     funcResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -781,7 +782,7 @@ Public Class PurchaseOrderPaymentGroup
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
         Catch ex As Exception
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Purchase Order Payment Group' Record: " & ex.Message, ex)

@@ -721,6 +721,7 @@ Public Class PurchaseOrderSundryCost
                         Dim unCheckedId As Integer
                         unCheckedId = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = unCheckedId
 
                         'if exists remove record
                         If RecordExists(filterArgs) Then
@@ -942,7 +943,7 @@ Public Class PurchaseOrderSundryCost
                     actionResult = New Core.MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, actionResult.ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         End If
                         actionResult.Result = IMethodResult.MethodResultStatus.Success
                     Else
@@ -998,7 +999,7 @@ Public Class PurchaseOrderSundryCost
                         End If
                         Return New Core.MethodResult(IMethodResult.MethodResultStatus.Success)
                     Catch ex As Exception
-                        If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then 'The SqlException for a foreign key violation
+                        If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then 'The SqlException for a foreign key violation
                             Return New Core.MethodResult(Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                         Return New Core.MethodResult("Error Deleting 'Purchase Order Sundry Cost' Record: " & ex.Message, ex)

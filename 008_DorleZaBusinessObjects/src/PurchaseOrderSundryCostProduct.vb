@@ -479,6 +479,7 @@ Public Class PurchaseOrderSundryCostProduct
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim uncheckedId As Integer = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id = uncheckedId
                         If RecordExists(PurchaseOrderSundryCostProduct) Then
                             EnforceDelete = True
                             Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(PurchaseOrderSundryCostProduct, False, True)
@@ -647,7 +648,7 @@ Public Class PurchaseOrderSundryCostProduct
                 Dim result As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -701,7 +702,7 @@ Public Class PurchaseOrderSundryCostProduct
                         ' SqlExceptions with this error code get the foreign key constraint
                         ' wording. Every other failure returns its raw message with a fixed
                         ' prefix.
-                        If CType(ex, SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -613,6 +613,7 @@ Public Class ReasonForLoss
             For c1 = 0 To unCheckedValues.Length - 1
                 Dim childId As Integer = CInt(unCheckedValues(c1))
                 .ClearFilterParameters()
+                .Id = childId
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim methRes As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -777,7 +778,7 @@ Public Class ReasonForLoss
             Case ISystemArguments.ClientTypeIndex.XmlWebService, ISystemArguments.ClientTypeIndex.TCPClient
                 myMRet = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myMRet.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(zalbeRexAction.Delete, value)
                     myMRet.Result = MethodResultStatus.Successful
                 Else
                     myMRet.Result = MethodResultStatus.SystemError
@@ -821,10 +822,10 @@ Public Class ReasonForLoss
 
             Return New MethodResult(MethodResultStatus.Successful)
         Catch ex As System.Exception
-            ' SqlExceptions with this ErrorCode get the foreign-key constraint message, so a
+            ' SqlExceptions with this Number get the foreign-key constraint message, so a
             ' reason still referenced elsewhere gives a readable error instead of the raw
             ' text.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Reason For Loss' Record: " & ex.Message, ex)

@@ -793,7 +793,7 @@ Public Class Region
 				Case ISystemArguments.ClientTypeIndex.ServerBusObj, ISystemArguments.ClientTypeIndex.WebServiceBusObj
 					Dim s As IMethodResult = New MethodResult
 					If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, s.ErrorMessage) Then
-						If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.DELETED, Me.ID)
+						If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.DELETED, value)
 						s.Result = IMethodResult.MethodResultStatus.Success
 					Else
 						s.Result = IMethodResult.MethodResultStatus.ServerFailed
@@ -806,10 +806,10 @@ Public Class Region
 						result = Me.OpenRecord(value)
 
 						' Test if record can be deleted and if so delete it.  Return status if failed or not found
-						If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
-							Return New MethodResult(IMethodResult.MethodResultStatus.Success)
-						ElseIf result.Result <> IMethodResult.MethodResultStatus.Success Then
+						If result.Result <> IMethodResult.MethodResultStatus.Success Then
 							Return result
+						ElseIf Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+							Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 						End If
 
 						' Warnings are ignored here regardless of the caller's ignoreWarnings
@@ -844,7 +844,7 @@ Public Class Region
 
 						Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 					Catch ex As Exception
-						If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+						If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
 							' FKey Violation
 							Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 						Else

@@ -512,6 +512,7 @@ Public Class ReworkPackrunTemplate
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim childValue As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = childValue
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             result = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -676,7 +677,7 @@ Public Class ReworkPackrunTemplate
             Case ISystemArguments.ClientTypeIndex.WinApplication, ISystemArguments.ClientTypeIndex.WebService
                 Dim result2 As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result2.ErrorMessage) Then   'mark as deleted but don't actually remove from database
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, value)
                     result2.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     result2.Result = IMethodResult.MethodResultStatus.FatalException
@@ -725,9 +726,9 @@ Public Class ReworkPackrunTemplate
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, value)
                     result = New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' SqlExceptions with this ErrorCode get a foreign-key message built by
+                    ' SqlExceptions with this Number get a foreign-key message built by
                     ' CoreApplication; any other exception reports its raw message.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = CInt(-2146232060) Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Dim message As String = CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message)
                         result = New MethodResult(message, ex)
                     Else

@@ -662,7 +662,7 @@ Public Class ReworkPackrunTemplateHandlingUnit
                 Dim finalResult As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, finalResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     finalResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -728,9 +728,9 @@ Public Class ReworkPackrunTemplateHandlingUnit
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
-            ' A SqlException with this ErrorCode gets its message through the foreign-key message
+            ' A SqlException with this Number gets its message through the foreign-key message
             ' builder. Every other failure gets the generic delete message.
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = CInt(-2146232060) Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & ex.Message, ex)

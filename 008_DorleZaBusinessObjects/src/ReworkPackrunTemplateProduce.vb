@@ -545,6 +545,7 @@ Select Case mSysArgs.ClientType
                 For i = 0 To unCheckedValues.Length - 1
                     Dim _Id As Integer = unCheckedValues(i)
                     .ClearFilterParameters()
+                    .Id("=") = _Id
                     ' Check if record on DB, if so we have to delete it
                     If RecordExists(_filterArgs) Then
                         ' EnforceDelete stays True on this instance after the loop, so later
@@ -729,7 +730,7 @@ Select Case mSysArgs.ClientType
                     _DeleteRecordResult.Result = IMethodResult.MethodResultStatus.Failed
                 Else
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     _DeleteRecordResult.Result = IMethodResult.MethodResultStatus.Successful
                 End If
@@ -785,10 +786,10 @@ Select Case mSysArgs.ClientType
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
             Catch myErr As Exception
-                ' Only a SqlException with this exact ErrorCode gets the foreign-key message from
+                ' Only a SqlException with this exact Number gets the foreign-key message from
                 ' CoreApplication. Every other failure falls through to the generic message below.
                 If TypeOf myErr Is System.Data.SqlClient.SqlException Then
-                    If CType(myErr, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If CType(myErr, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(myErr.Message), myErr)
                     End If
                 End If

@@ -811,6 +811,7 @@ Public Class ReworkPackrunTemplateVariety
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim lngListId As Integer = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id("=") = lngListId
                         If RecordExists(mFilterArgs) Then
                             EnforceDelete = True
                             Dim result As IMethodResult = DeleteRecordsByFilterArguments(mFilterArgs, False, True)
@@ -988,7 +989,7 @@ Public Class ReworkPackrunTemplateVariety
                 Dim meth As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, meth.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     meth.Result = IMethodResult.MethodResultStatus.Ok
                 Else
@@ -1045,7 +1046,7 @@ Public Class ReworkPackrunTemplateVariety
                     Return New MethodResult(IMethodResult.MethodResultStatus.Ok)
 
                 Catch ex As Exception
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Rework Packrun Template Variety' Record: " & ex.Message, ex)

@@ -522,6 +522,7 @@ Public Class ReworkResult : Inherits BaseBusinessClass
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim idToCheck As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = idToCheck
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim deleteResults As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -670,7 +671,7 @@ Public Class ReworkResult : Inherits BaseBusinessClass
                 Dim methResult As IMethodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     methResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -717,7 +718,7 @@ Public Class ReworkResult : Inherits BaseBusinessClass
                     ' SqlExceptions with this error code go through the foreign-key message
                     ' helper; every other failure gets the generic text with the exception
                     ' message.
-                    If TypeOf Ex Is System.Data.SqlClient.SqlException AndAlso CType(Ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf Ex Is System.Data.SqlClient.SqlException AndAlso CType(Ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(Ex.Message), Ex)
                     Else
                         Return New MethodResult("Error Deleting 'Rework Result' Record: " & Ex.Message, Ex)

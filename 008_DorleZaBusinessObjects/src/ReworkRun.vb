@@ -732,6 +732,7 @@ Public Class ReworkRun
                         unChValue = unCheckedValues(i)
                         'Delete if it exists already
                         .ClearFilterParameters()
+                        .Id = unChValue
                         If RecordExists(searchArgs) Then
                             EnforceDelete = True
                             Dim dR As IMethodResult = DeleteRecordsByFilterArguments(searchArgs, False, True)
@@ -882,7 +883,7 @@ Public Class ReworkRun
             Case ISystemArguments.ClientTypeIndex.is360Client, ISystemArguments.ClientTypeIndex.isWRClient
                 cr = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, cr.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     cr.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     cr.Result = IMethodResult.MethodResultStatus.SystemError
@@ -927,7 +928,7 @@ Public Class ReworkRun
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Rework Run' Record: " & ex.Message, ex)

@@ -553,6 +553,7 @@ Public Class ReworkRunLabourUnits
                     For idx = 0 To unCheckedValues.Length - 1
                         childKey = unCheckedValues(idx)
                         .ClearFilterParameters()
+                        .Id("=") = childKey
                         If RecordExists(filterArgs) = True Then
                             ' EnforceDelete stays set on this instance after the loop and affects
                             ' any later delete made through it.
@@ -774,7 +775,7 @@ Public Class ReworkRunLabourUnits
 
                 deleteResult = New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, deleteResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     deleteResult.Result = IMethodResult.MethodResultStatus.OK
                 Else
                     deleteResult.Result = IMethodResult.MethodResultStatus.Fatal
@@ -820,11 +821,11 @@ Public Class ReworkRunLabourUnits
                     Return New MethodResult(IMethodResult.MethodResultStatus.OK)
 
                 Catch ex As Exception
-                    ' Only a SqlException with this ErrorCode is turned into the message built by
+                    ' Only a SqlException with this Number is turned into the message built by
                     ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the
                     ' generic message.
                     If TypeOf ex Is SqlException Then
-                        If DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                        If DirectCast(ex, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

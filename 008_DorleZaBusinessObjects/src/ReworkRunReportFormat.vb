@@ -625,6 +625,7 @@ Public Class ReworkRunReportFormat : Inherits BaseBusinessClass
             For i As Integer = 0 To unCheckedValues.Length - 1 Step 1
                 Dim detailVariantId As Integer = CType(unCheckedValues(i), Integer)
                 .ClearFilterParameters()
+                .Id("=") = detailVariantId
 
                 If RecordExists(filterArgs) Then
                     ' EnforceDelete stays True on this instance after the loop and affects later
@@ -793,7 +794,7 @@ Public Class ReworkRunReportFormat : Inherits BaseBusinessClass
             Case Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.WindowsClient, Torvovia.Interfaces.ISystemArguments.ClientTypeIndex.RestFullClient
                 mr = New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, Me.EnforceDelete, mr.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.delete, ID)
+                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.delete, value)
                     mr.Result = IMethodResult.MethodResultStatus.Passed
                 Else
                     mr.Result = IMethodResult.MethodResultStatus.ServiceFailed
@@ -835,10 +836,10 @@ Public Class ReworkRunReportFormat : Inherits BaseBusinessClass
             If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.delete, value)
             Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Passed)
         Catch ex As Exception
-            ' SqlExceptions with this ErrorCode go through the foreign-key constraint message
+            ' SqlExceptions with this Number go through the foreign-key constraint message
             ' builder. All other exceptions get a generic message that includes the exception
             ' text.
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New Torvovia.Core.MethodResult("Error Deleting 'Rework Run Report Format' Record: " & ex.Message, ex)

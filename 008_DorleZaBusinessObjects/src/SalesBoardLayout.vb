@@ -561,6 +561,7 @@ Public Class SalesBoardLayout
                 '* use the parameter args to perform the SQL Functions as usual.
                 Dim unCheckedId As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = unCheckedId
                 If RecordExists(filterArgs) Then
                     '* Enforced
                     EnforceDelete = True
@@ -755,7 +756,7 @@ Public Class SalesBoardLayout
                 Dim methodResult As Torvovia.Interfaces.IMethodResult = New Torvovia.Core.MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, methodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.eDelete, ID)
+                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.eDelete, value)
                     End If
                     methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.eOK
                 Else
@@ -812,8 +813,7 @@ Public Class SalesBoardLayout
             DeleteRecordAudit()
 
             If broadCastEvents Then
-                ' The broadcast carries the id that was passed in. The rich/thin path above
-                ' broadcasts ID instead.
+                ' The broadcast carries the id that was passed in, as does the rich/thin path above.
                 Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.eDelete, value)
             End If
 
@@ -822,9 +822,9 @@ Public Class SalesBoardLayout
         Catch ex As Exception
 
             If TypeOf ex Is SqlClient.SqlException Then
-                ' Only a SqlException with this exact ErrorCode gets the foreign-key message.
+                ' Only a SqlException with this exact Number gets the foreign-key message.
                 ' Every other failure is reported with the generic text plus ex.Message.
-                If (CType(ex, SqlClient.SqlException).ErrorCode = -2146232060) Then
+                If (CType(ex, SqlClient.SqlException).Number = 547) Then
                     Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

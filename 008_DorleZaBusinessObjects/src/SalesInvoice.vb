@@ -608,6 +608,7 @@ Public Class SalesInvoice
                     For n As Integer = 0 To unCheckedValues.Length - 1
                         Dim myChildId As Integer = CInt(unCheckedValues(n))
                         .ClearFilterParameters()
+                        .Id = myChildId
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True 'Force the deletion of the record regardless of record keeping methodology
                             Dim rtnX As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -789,7 +790,7 @@ Public Class SalesInvoice
                 Case ISystemArguments.ClientTypeIndex.Client, ISystemArguments.ClientTypeIndex.Combined
                     Dim rtnM As New MethodResult()
                     If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, MyBase.EnforceDelete, rtnM.ErrorMessage) Then
-                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         rtnM.Result = IMethodResult.MethodResultStatus.Success
                     Else
                         rtnM.Result = IMethodResult.MethodResultStatus.Failure
@@ -848,12 +849,12 @@ Public Class SalesInvoice
                         If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     Catch ex As Exception
-                        ' Only a SqlException with exactly this ErrorCode gets the message
+                        ' Only a SqlException with exactly this Number gets the message
                         ' built by CreateForeignKeyConstraintErrorMessage. Every other
                         ' failure, including other SqlExceptions, gets the generic message
                         ' below.
                         If TypeOf (ex) Is SqlClient.SqlException Then
-                            If DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                            If DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                                 Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                             End If
                         End If

@@ -597,6 +597,7 @@ Public Class SalesInvoiceFile
                     For c As Integer = 0 To unCheckedValues.Length - 1
                         recordId = CInt(unCheckedValues(c))
                         .ClearFilterParameters()
+                        .Id("=") = recordId
                         If Me.RecordExists(filterargs) Then
                             ' EnforceDelete stays True on this object after the loop, so it
                             ' also applies to later deletes made through this instance.
@@ -823,7 +824,7 @@ Public Class SalesInvoiceFile
                 deleteResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, deleteResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     deleteResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -884,7 +885,7 @@ Public Class SalesInvoiceFile
                     ' When the SqlException carries this error code, its message is passed to
                     ' CoreApplication.CreateForeignKeyConstraintErrorMessage. Every other
                     ' exception is returned with the generic prefix below.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
 

@@ -407,6 +407,7 @@ Public Class SalesInvoiceFileImportFormat
             For i = 0 To unCheckedValues.Length - 1
                 val = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = val
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True ' Don't think this is required but both tables are lookup tables.
                     Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -540,7 +541,7 @@ Public Class SalesInvoiceFileImportFormat
                  , ISystemArguments.ClientTypeIndex.Local
                 Dim localResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, localResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.DeleteRecord, ID)
+                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     localResult.Result = MethodResultStatus.Success
                 Else
                     localResult.Result = MethodResultStatus.Unexpected
@@ -583,7 +584,7 @@ Public Class SalesInvoiceFileImportFormat
         Catch ex As Exception
             ' Only SQL errors with this error code get the foreign-key wording from
             ' CoreApplication; everything else gets the generic delete message.
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Sales Invoice File Import Format' Record: " & ex.Message, ex)

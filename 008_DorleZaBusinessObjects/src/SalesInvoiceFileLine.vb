@@ -680,6 +680,7 @@ Public Class SalesInvoiceFileLine
                     For i = 0 To unCheckedValues.Length - 1
                         Dim myValue As Integer = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id("=") = myValue
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             Result = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -874,7 +875,7 @@ Public Class SalesInvoiceFileLine
                 Dim providerResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     providerResult.Result = IMethodResult.MethodResultStatus.Success
                     Result = providerResult
@@ -927,7 +928,7 @@ Public Class SalesInvoiceFileLine
                 Catch myException As Exception
                     If TypeOf (myException) Is SqlClient.SqlException Then
                         Dim sqlEx = DirectCast(myException, SqlClient.SqlException)
-                        If sqlEx.ErrorCode = -2146232060 Then
+                        If sqlEx.Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(myException.Message), myException)
                         End If
                     End If

@@ -638,6 +638,7 @@ Imports Torvovia.Interfaces
                     For i = 0 To unCheckedValues.Length - 1
                         myId = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id = myId
                         If RecordExists(filterArgs) = True Then
                             ' EnforceDelete stays set on this object after the method returns, so
                             ' later DeleteRecord calls on the same instance also skip the
@@ -868,7 +869,7 @@ Imports Torvovia.Interfaces
                 Dim oMethod As New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, oMethod.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     oMethod.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK
                 Else
@@ -939,7 +940,7 @@ Imports Torvovia.Interfaces
                     ' Only a SqlException with this error code gets the foreign-key wording. Any
                     ' other exception returns the general delete error with the exception
                     ' attached.
-                    If TypeOf exc Is SqlClient.SqlException AndAlso DirectCast(exc, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf exc Is SqlClient.SqlException AndAlso DirectCast(exc, SqlClient.SqlException).Number = 547 Then
 
                         Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(exc.Message), exc)
 

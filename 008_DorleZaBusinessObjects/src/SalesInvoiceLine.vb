@@ -661,6 +661,7 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
 			'in the join table
 			Dim intChildId As Integer = CInt(unCheckedValues(i))
 			.ClearFilterParameters()
+			.Id("=") = intChildId
 
 			If RecordExists(filtargs) Then
 				EnforceDelete = True
@@ -827,7 +828,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
 		Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.TabletPC
 			datastr = New MethodResult
 			If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, datastr.ErrorMessage) Then
-				If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Removed, Me.ID)
+				If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Removed, value)
 				datastr.Result = IMethodResult.MethodResultStatus.EditOK
 			Else
 				datastr.Result = IMethodResult.MethodResultStatus.UserFeedBack
@@ -886,7 +887,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
 
 	Catch ex As Exception
 		If TypeOf ex Is System.Data.SqlClient.SqlException Then
-			If DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+			If DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
 				'A foreign key constriant error
 				Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 			End If

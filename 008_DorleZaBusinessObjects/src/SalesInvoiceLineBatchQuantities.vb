@@ -608,6 +608,7 @@ Public Class SalesInvoiceLineBatchQuantities
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim iValue As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = iValue
 
                         If Me.RecordExists(iFilterArgs) Then
                             Me.EnforceDelete = True
@@ -790,7 +791,7 @@ Public Class SalesInvoiceLineBatchQuantities
                 Dim mResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, mResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     mResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -855,7 +856,7 @@ Public Class SalesInvoiceLineBatchQuantities
 
                 Catch SqlEx As SqlClient.SqlException
 
-                    If SqlEx.ErrorCode = -2146232060 Then
+                    If SqlEx.Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(SqlEx.Message), SqlEx)
                     Else
                         Return New MethodResult("Error Deleting 'Sales Invoice Line Batch Quantities' Record: " & SqlEx.Message, SqlEx)

@@ -584,6 +584,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                         Dim objectIdNo As Integer = CType(unCheckedValues(j), Integer)
 
                         .ClearFilterParameters()
+                        .Id = objectIdNo
                         If RecordExists(myFilterArgs) Then
                             EnforceDelete = True
                             Dim result As IMethodResult = DeleteRecordsByFilterArguments(myFilterArgs, False, True)
@@ -745,7 +746,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                 Dim deleteResults As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, deleteResults.ErrorMessage) = True Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.deleted, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.deleted, value)
                     End If
                     deleteResults.Result = IMethodResult.MethodResultStatus.Succeeded
                 Else
@@ -801,7 +802,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                 Catch ex As Exception
                     ' See if it matches the Foreign Key Constraint Violation Number
                     If TypeOf ex Is SqlException Then
-                        If DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                        If DirectCast(ex, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -754,6 +754,7 @@ Public Class SalesModifier
                     For l As Integer = 0 To unCheckedValues.Length - 1
                         Dim value As Integer = CInt(unCheckedValues(l))
                         .ClearFilterParameters()
+                        .Id("=") = value
                         If RecordExists(args) Then
 
                             ' EnforceDelete stays True on this instance after the loop.
@@ -934,7 +935,7 @@ Public Class SalesModifier
             Case ISystemArguments.ClientTypeIndex.ClientServer, ISystemArguments.ClientTypeIndex.Terminal
                 result = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.deleting, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.deleting, value)
                     result.Result = MethodResultStatus.Successful
                     Return result
                 End If
@@ -974,7 +975,7 @@ Public Class SalesModifier
                 Catch SqlExceptionError As System.Data.SqlClient.SqlException
                     ' This error code gets the shared foreign-key message, while any other
                     ' SqlException keeps its own text.
-                    If SqlExceptionError.ErrorCode = -2146232060 Then
+                    If SqlExceptionError.Number = 547 Then
                         result = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(SqlExceptionError.Message), SqlExceptionError)
                     Else
                         result = New MethodResult("Error Deleting 'Sales Modifier' Record: " & SqlExceptionError.Message, SqlExceptionError)

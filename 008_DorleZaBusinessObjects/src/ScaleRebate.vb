@@ -692,6 +692,7 @@ Public Class ScaleRebate : Inherits BaseBusinessClass
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim uncheckedId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = uncheckedId
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -832,7 +833,7 @@ Public Class ScaleRebate : Inherits BaseBusinessClass
                 result = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -883,7 +884,7 @@ Public Class ScaleRebate : Inherits BaseBusinessClass
                 Catch ex As Exception
                     ' Errors with this code are reported through the foreign-key message
                     ' builder; any other failure reports its raw message.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Scale Rebate' Record: " & ex.Message, ex)

@@ -474,6 +474,7 @@ Public Class ScaleRebateRates
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim unCheckedId As Integer = CType(unCheckedValues(i), Integer)
                 .ClearFilterParameters()
+                .Id("=") = unCheckedId
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -613,7 +614,7 @@ Public Class ScaleRebateRates
             Case ISystemArguments.ClientTypeIndex.Soap, ISystemArguments.ClientTypeIndex.RadSoap
                 Dim soapResult As IMethodResult = New MethodResult
                 If (mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, soapResult.ErrorMessage)) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     soapResult.Result = IMethodResult.MethodResultStatus.OK
                 Else
                     soapResult.Result = IMethodResult.MethodResultStatus.Failed
@@ -660,7 +661,7 @@ Public Class ScaleRebateRates
             If TypeOf ex Is SqlClient.SqlException Then
                 ' Errors with this code get the foreign-key message built by CoreApplication. All
                 ' other exceptions fall through to the generic message below.
-                If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -671,6 +671,7 @@ Public Class Season
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         intVal = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id = intVal
 
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
@@ -894,7 +895,7 @@ Public Class Season
             Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WebApi
                 result = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     result.Result = IMethodResult.MethodResultStatus.Failed
@@ -939,7 +940,7 @@ Public Class Season
                 Catch ex As Exception
                     ' A foreign-key conflict is turned into a message naming the referencing
                     ' data. Any other exception gets the generic message.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then   ' In English: "DELETE statement conflicted with COLUMN REFERENCE constraint "EntryForeignKeyName"
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then   ' In English: "DELETE statement conflicted with COLUMN REFERENCE constraint "EntryForeignKeyName"
                         ' Entry being referenced by another table.
                         Dim errorMessage As String = CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message)
                         Return New MethodResult(errorMessage, ex)

@@ -827,6 +827,7 @@ Public Class SecurityGroup
             For iCount = 0 To unCheckedValues.Length - 1
                 Dim iValue As Integer = CInt(unCheckedValues(iCount))
                 .ClearFilterParameters()
+                .Id = iValue
                 If Me.RecordExists(fa) Then
                     Me.EnforceDelete = True
                     Dim rr As IMethodResult = Me.DeleteRecordsByFilterArguments(fa, False, True)
@@ -1069,7 +1070,7 @@ Public Class SecurityGroup
                 ' and broadcast only when it reports success.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteStatus, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteStatus, value)
                     End If
                     mr.Result = MethodResultStatus.Successful
                 Else
@@ -1118,7 +1119,7 @@ Public Class SecurityGroup
         Catch ex As Exception
             If TypeOf (ex) Is SqlException Then
                 Dim se As SqlException = DirectCast(ex, System.Data.SqlClient.SqlException)
-                If se.ErrorCode = -2146232060 Then
+                If se.Number = 547 Then
                     Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -920,7 +920,7 @@ Public Class SecurityGroupFunctionality
                 methodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.saDelete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.saDelete, value)
                     End If
                     methodResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -963,8 +963,8 @@ Public Class SecurityGroupFunctionality
                     DeleteRecordAudit()
 
                     If broadCastEvents Then
-                        ' The local branch broadcasts the id that was passed in, while the
-                        ' remote branch broadcasts Me.ID.
+                        ' The local branch broadcasts the id that was passed in, as does the
+                        ' remote branch.
                         Broadcast(IObjectEvents.zalbeRexAction.saDelete, value)
                     End If
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
@@ -973,7 +973,7 @@ Public Class SecurityGroupFunctionality
                     ' A SqlException with this error code is given the message from
                     ' CoreApplication.CreateForeignKeyConstraintErrorMessage. Every other
                     ' exception gets the generic delete message.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Security Group Functionality' Record: " & ex.Message, ex)

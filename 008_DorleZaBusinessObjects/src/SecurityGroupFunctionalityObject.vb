@@ -571,6 +571,7 @@ Partial Public Class SecurityGroupFunctionalityObject
             For i = 0 To unCheckedValues.Length - 1
                 Dim recordId As Integer = unCheckedValues(i)
                 .ClearFilterParameters()
+                .Id("=") = recordId
 
                 ' Only delete the record if it exists
                 If RecordExists(filterArgs) = True Then
@@ -746,7 +747,7 @@ Partial Public Class SecurityGroupFunctionalityObject
                 Dim method As New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, method.ErrorMessage) = True Then
                     If broadCastEvents = True Then
-                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     method.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Ok
                 Else
@@ -806,7 +807,7 @@ Partial Public Class SecurityGroupFunctionalityObject
         Catch e As Exception
 
             '   Check for Database Constraint error
-            If TypeOf e Is System.Data.SqlClient.SqlException AndAlso CType(e, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf e Is System.Data.SqlClient.SqlException AndAlso CType(e, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(e.Message), e)
             End If
 

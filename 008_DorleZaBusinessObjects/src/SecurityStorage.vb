@@ -583,6 +583,7 @@ Partial Public Class SecurityStorage
                     For i = 0 To unCheckedValues.Length - 1
                         Dim t As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = t
 
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
@@ -773,7 +774,7 @@ Partial Public Class SecurityStorage
             Case ISystemArguments.ClientTypeIndex.Virtual, ISystemArguments.ClientTypeIndex.Remoteable
                 result = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     result.Result = IMethodResult.MethodResultStatus.SaveFailed
@@ -789,10 +790,10 @@ Partial Public Class SecurityStorage
                     ' A DeletedDate already before the server date means the record is deleted.
                     ' Unless EnforceDelete is set, deleting it again returns Success and changes
                     ' nothing.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
-                        Return New MethodResult(IMethodResult.MethodResultStatus.Success)
-                    ElseIf result.Result <> IMethodResult.MethodResultStatus.Success Then
+                    If result.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return result
+                    ElseIf DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+                        Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 
                     ' Warnings are always ignored here. Only an error from DeleteRecordOK stops
@@ -829,7 +830,7 @@ Partial Public Class SecurityStorage
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         'This fk constraint error message currently supports SQL server only...
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else

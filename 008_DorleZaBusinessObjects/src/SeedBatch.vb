@@ -1030,6 +1030,7 @@ Public Class SeedBatch
             For i = 0 To unCheckedValues.Length - 1
                 Dim newId = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id = newId
                 If RecordExists(filter) Then
                     Me.EnforceDelete = True
                     Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(filter, False, True)
@@ -1281,7 +1282,7 @@ Public Class SeedBatch
 
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myResult.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     myResult.Result = IMethodResult.MethodResultStatus.Complete
                 Else
                     myResult.Result = IMethodResult.MethodResultStatus.Error
@@ -1333,7 +1334,7 @@ Public Class SeedBatch
             Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
         Catch ex As Exception
 
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Seed Batch' Record: " & ex.Message, ex)

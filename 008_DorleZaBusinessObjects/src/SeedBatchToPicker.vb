@@ -665,6 +665,8 @@ Public Class SeedBatchToPicker
                         '## DELETE
                         '
                         .ClearFilterParameters()
+                        .SeedBatchId = id
+                        .PickerId = objectId
                         If RecordExists(filterArgs) Then
                             '
                             '## DELETE THE PARENT - ENFORCE DELETE: DELETE ALL CHILDREN TOO
@@ -865,7 +867,7 @@ Public Class SeedBatchToPicker
                     myResult = New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, myResult.ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, Me.ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                         End If
                         myResult.Result = IMethodResult.MethodResultStatus.SuccessWithResults
                     Else
@@ -926,11 +928,11 @@ Public Class SeedBatchToPicker
 
                     Catch ex As Exception
 
-                        ' Only a SqlException with exactly this ErrorCode gets the foreign-key
+                        ' Only a SqlException with exactly this Number gets the foreign-key
                         ' wording. Every other exception, SQL or not, gets the generic message
                         ' with ex.Message appended.
                         If TypeOf ex Is SqlException AndAlso _
-                        CType(ex, SqlException).ErrorCode = -2146232060 Then
+                        CType(ex, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
 

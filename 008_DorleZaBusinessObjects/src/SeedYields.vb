@@ -598,6 +598,7 @@ Public Class SeedYields
 					For i As Integer = 0 To unCheckedValues.Length - 1
 						Dim id As Integer = CInt(unCheckedValues(i))
 						.ClearFilterParameters()
+						.Id("=") = id
 						If RecordExists(filterArgs) Then
 							EnforceDelete = True
 							Dim delRes As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -774,7 +775,7 @@ Public Class SeedYields
 				Dim wsResult As New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, wsResult.ErrorMessage) Then
 					If broadCastEvents Then
-						Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+						Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 					End If
 					wsResult.Result = IMethodResult.MethodResultStatus.Success
 				Else
@@ -827,7 +828,7 @@ Public Class SeedYields
 
 				Catch ex As Exception
 
-					If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+					If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
 						Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					Else
 						Return New MethodResult("Error Deleting 'Seed Yields' Record: " & ex.Message, ex)

@@ -1165,6 +1165,7 @@ Public Class ServiceInvoice
 			For i As Integer = 0 To unCheckedValues.Length - 1
 				myCheckedValue = CInt(unCheckedValues(i))
 				.ClearFilterParameters()
+				.Id = myCheckedValue
 				If RecordExists(dfFilterArgs) Then
 					EnforceDelete = True
 					Dim methodResult As IMethodResult = DeleteRecordsByFilterArguments(dfFilterArgs, False, True)
@@ -1379,7 +1380,7 @@ Public Class ServiceInvoice
 				results = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, results.ErrorMessage) Then
 					If broadCastEvents Then
-						Broadcast(IObjectEvents.zalbeRexAction.Remove, ID)
+						Broadcast(IObjectEvents.zalbeRexAction.Remove, value)
 					End If
 					results.Result = IMethodResult.MethodResultStatus.Success
 				Else
@@ -1436,7 +1437,7 @@ Public Class ServiceInvoice
 
 			'check if record can be deleted (Foreign Keys, etc.)
 
-			If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+			If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
 				Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 			End If
 

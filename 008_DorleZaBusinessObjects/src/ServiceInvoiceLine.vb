@@ -744,6 +744,7 @@ Imports System.Data.SqlClient
           For i As Integer = 0 To unCheckedValues.Length - 1
             Dim iUnCheckedId As Integer = CInt(unCheckedValues(i))
             .ClearFilterParameters()
+            .Id("=") = iUnCheckedId
             If RecordExists(filterArgs) Then
               EnforceDelete = True
               Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -901,7 +902,7 @@ Imports System.Data.SqlClient
           result = New MethodResult()
           If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
             If broadCastEvents Then
-              Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+              Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
             End If
             result.Result = IMethodResult.MethodResultStatus.Success
           Else
@@ -945,7 +946,7 @@ Imports System.Data.SqlClient
           Catch ex As Exception
             ' SqlExceptions with this error code are reported through the foreign-key constraint
             ' message. Every other exception gets the generic deletion message.
-            If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
               Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Service Invoice Line' Record: " & ex.Message, ex)

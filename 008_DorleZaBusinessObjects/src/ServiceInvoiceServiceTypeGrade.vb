@@ -672,6 +672,7 @@ Dim value As Integer = unCheckedValues(i)
 
 With filterArgs
 .ClearFilterParameters()
+.Id("=") = value
 
 If RecordExists(filterArgs) Then
 	EnforceDelete = True
@@ -892,7 +893,7 @@ End If
             ' soft-delete check below.
             If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, dal.ErrorMessage) Then
                 If broadCastEvents Then
-                    Broadcast(zalbeRexAction.RecordDeleted, ID)
+                    Broadcast(zalbeRexAction.RecordDeleted, value)
                 End If
                 dal.Result = MethodResultStatus.Success
             Else
@@ -965,7 +966,7 @@ Return New MethodResult(MethodResultStatus.Success)
 Catch sqlEx As SqlClient.SqlException
 ' SQL errors with this code get a message built for foreign-key conflicts; any other
 ' failure is wrapped with the class name.
-If sqlEx.ErrorCode = -2146232060 Then
+If sqlEx.Number = 547 Then
 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(sqlEx.Message), sqlEx)
 Else
 Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & sqlEx.Message, sqlEx)

@@ -495,6 +495,7 @@ Public Class ServiceInvoiceServiceTypePackrunType
             For n As Integer = 0 To unCheckedValues.Length - 1
                 value = unCheckedValues(n)
                 .ClearFilterParameters()
+                .Id("=") = value
 
                 If Me.RecordExists(args) = False Then
                     Continue For
@@ -654,7 +655,7 @@ Public Class ServiceInvoiceServiceTypePackrunType
                 Dim providerResult As New MethodResult
                 If mSysargs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, providerResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     providerResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -708,10 +709,10 @@ Public Class ServiceInvoiceServiceTypePackrunType
         Catch ex As Exception
 
 
-            ' A SqlException with this ErrorCode is reported through
+            ' A SqlException with this Number is reported through
             ' CoreApplication.CreateForeignKeyConstraintErrorMessage; every other exception gets a
             ' generic message ending in ex.Message.
-            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
 
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 

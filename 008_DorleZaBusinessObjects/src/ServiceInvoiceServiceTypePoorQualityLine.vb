@@ -489,6 +489,7 @@ Public Class ServiceInvoiceServiceTypePoorQualityLine
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         rowValue = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = rowValue
                         If RecordExists(fltArg) Then
                             Me.EnforceDelete = True
                             Dim result As IMethodResult = Me.DeleteRecordsByFilterArguments(fltArg, False, True)
@@ -718,7 +719,7 @@ Public Class ServiceInvoiceServiceTypePoorQualityLine
                 Dim methodResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, methodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, value)
                     End If
                     methodResult.Result = IMethodResult.MethodResultStatus.Complete
                 Else
@@ -763,7 +764,7 @@ Public Class ServiceInvoiceServiceTypePoorQualityLine
                     End If
                     Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
                 Catch ex As System.Exception
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Service Invoice Service Type Poor Quality Line' Record: " & ex.Message, ex)

@@ -482,6 +482,7 @@ Public Class ServiceInvoiceStatus
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim uKey As Integer = unCheckedValues(i)
                 .ClearFilterParameters()
+                .Id = uKey
                 'business logic here if necessary
                 If Me.RecordExists(filterArgs) Then
                     Me.EnforceDelete = True
@@ -638,7 +639,7 @@ Public Class ServiceInvoiceStatus
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, Torvovia.Interfaces.IDataObject), value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Destroy, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Destroy, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -697,7 +698,7 @@ Public Class ServiceInvoiceStatus
         Catch ex As Exception
             ' A SqlException with this error code gets the shared foreign key message. Every
             ' other exception gets a generic message that includes the exception text.
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Service Invoice Status' Record: " & ex.Message, ex)

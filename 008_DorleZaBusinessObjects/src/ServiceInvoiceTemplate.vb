@@ -770,6 +770,7 @@ Imports System.Data.Common
             For counter As Integer = 0 To unCheckedValues.Length - 1
                 Dim currentKey As Integer = CType(unCheckedValues(counter), Integer)
                 .ClearFilterParameters()
+                .Id("=") = currentKey
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     result2 = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -951,7 +952,7 @@ Imports System.Data.Common
                 result = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -1004,7 +1005,7 @@ Imports System.Data.Common
         Catch ex As Exception
             ' A matching SqlException is shown with the foreign-key message from CoreApplication.
             ' Any other exception gets the generic delete message with the raw text.
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Service Invoice Template' Record: " & ex.Message, ex)

@@ -972,7 +972,7 @@ Imports System.Data.SqlClient
                 Method_Result = New MethodResult
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, Method_Result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(zalbeRexAction.Deleted, ID)
+                    If broadCastEvents Then Broadcast(zalbeRexAction.Deleted, value)
                     Method_Result.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     Method_Result.Result = IMethodResult.MethodResultStatus.FailedDataProvider
@@ -1019,7 +1019,7 @@ Imports System.Data.SqlClient
                     ' Only this SqlException error code is turned into the foreign key constraint
                     ' message. Every other exception gets the generic message with the driver text
                     ' appended.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else : Return New MethodResult("Error Deleting 'Service Invoice Template Default' Record: " & ex.Message, ex)
                     End If

@@ -810,6 +810,7 @@ Public Class ServiceInvoiceTemplateLine
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim serviceInvoiceTemplateLineId As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id = serviceInvoiceTemplateLineId
                 If Me.RecordExists(filterArgs) Then
                     Me.EnforceDelete = True
                     result = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -991,7 +992,7 @@ Public Class ServiceInvoiceTemplateLine
             Case ISystemArguments.ClientTypeIndex.WinCommFoundationClient, ISystemArguments.ClientTypeIndex.Console
                 result = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     result.Result = IMethodResult.MethodResultStatus.FailedAccessDenied
@@ -1038,7 +1039,7 @@ Public Class ServiceInvoiceTemplateLine
 
         Catch ex As Exception
             If TypeOf (ex) Is SqlClient.SqlException Then
-                If DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

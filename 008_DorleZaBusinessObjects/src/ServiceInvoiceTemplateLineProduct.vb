@@ -448,6 +448,7 @@ Imports System.ComponentModel
 					For i = 0 To unCheckedValues.Length - 1
 						Dim id = CInt(unCheckedValues(i))
 						.ClearFilterParameters()
+						.Id("=") = id
 						If RecordExists(filterArgs) Then
 							' EnforceDelete stays True on this instance after the loop. Later
 							' DeleteRecord calls on the same object skip the already-deleted
@@ -607,7 +608,7 @@ Imports System.ComponentModel
 					Return methodResult
 				End If
 				If broadCastEvents Then
-					Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+					Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
 				End If
 				methodResult.Result = IMethodResult.MethodResultStatus.Good
 				Return methodResult
@@ -646,7 +647,7 @@ Imports System.ComponentModel
 					' Only a SqlException with this exact error code gets the foreign-key
 					' style message. Any other failure is reported with the raw exception
 					' text.
-					If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+					If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					Else
 						Return New MethodResult("Error Deleting 'Service Invoice Template Line Product' Record: " & ex.Message, ex)

@@ -752,6 +752,7 @@ Public Class ServiceInvoiceType
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim foreignIdValue As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = foreignIdValue
                         If RecordExists(datChild) = True Then
                             Me.EnforceDelete = True
                             Dim myResult As IMethodResult = DeleteRecordsByFilterArguments(datChild, False, True)
@@ -951,7 +952,7 @@ Public Class ServiceInvoiceType
                 Dim result As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myReturnResult.ErrorMessage)
 
                 If result Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.zalbeRexDelete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.zalbeRexDelete, value)
                     myReturnResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     myReturnResult.Result = IMethodResult.MethodResultStatus.Failure_NOT_CAUGHT_BY_PROVIDER
@@ -999,11 +1000,11 @@ Public Class ServiceInvoiceType
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode gets a foreign-key message built from
+                    ' A SqlException with this Number gets a foreign-key message built from
                     ' the SQL text. Any other exception becomes a generic failure result.
                     If TypeOf ex Is SqlException Then
 
-                        If CType(ex, SqlException).ErrorCode = &H80131904 Then
+                        If CType(ex, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 
                         End If

@@ -565,6 +565,7 @@ Public Class ShiftType
         For i As Integer = 0 To unCheckedValues.Length - 1
             Dim childId As Integer = CInt(unCheckedValues(i))
             f.ClearFilterParameters()
+            f.Id = childId
 
             If RecordExists(f) Then
                 EnforceDelete = True
@@ -732,7 +733,7 @@ Public Class ShiftType
                 Dim datMethodResult As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, datMethodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     datMethodResult.Result = IMethodResult.MethodResultStatus.SUCCESS
                 Else
@@ -783,9 +784,9 @@ Public Class ShiftType
             Return New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
 
         Catch ex As Exception
-            ' A SqlException with this ErrorCode gets its message rewritten as a foreign-key
+            ' A SqlException with this Number gets its message rewritten as a foreign-key
             ' constraint message; every other failure gets the generic text.
-            If (TypeOf ex Is SqlClient.SqlException) AndAlso (CType(ex, SqlClient.SqlException).ErrorCode = -2146232060) Then
+            If (TypeOf ex Is SqlClient.SqlException) AndAlso (CType(ex, SqlClient.SqlException).Number = 547) Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
 

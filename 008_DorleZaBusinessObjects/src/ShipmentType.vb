@@ -496,6 +496,7 @@ Partial Public Class ShipmentType
                     For counter As Integer = 0 To unCheckedValues.Length - 1
                         Dim childKey As Integer = CInt(unCheckedValues(counter))
                         .ClearFilterParameters()
+                        .Id("=") = childKey
 
                         If RecordExists(filterArgs) Then
                             ' Delete as it no longer exists i.e. 'checked' removed as unchecked
@@ -719,7 +720,7 @@ Partial Public Class ShipmentType
             Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.WebServices
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(DirectCast(Me, IDataObject), value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.raDelete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.raDelete, value)
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     result.Result = IMethodResult.MethodResultStatus.BrokenBusinessRule
@@ -778,8 +779,8 @@ Partial Public Class ShipmentType
                     'Check for foreign key constraint error
                     If ex.GetType Is GetType(SqlClient.SqlException) Then
                         Dim oSQLErr As SqlClient.SqlException = CType(ex, SqlClient.SqlException)
-                        'ErrorCode -2146232060 = Foreign Key Constraint error
-                        If oSQLErr.ErrorCode = -2146232060 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
+                        'Number 547 = Foreign Key Constraint error
+                        If oSQLErr.Number = 547 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
 
                     Return New MethodResult("Error Deleting 'Shipment Type' Record: " & ex.Message, ex)

@@ -728,6 +728,7 @@ Public Class ShippingCompany
                         Dim uncheckedId = CInt(unCheckedValues(i))
 
                         .ClearFilterParameters()
+                        .Id = uncheckedId
                         If Me.RecordExists(myFilter) Then
                             '// Record Exists so lets delete it.
                             Me.EnforceDelete = True
@@ -967,7 +968,7 @@ Public Class ShippingCompany
                 Dim iRowsAffected = Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mr.ErrorMessage)
                 If iRowsAffected Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     mr.Result = IMethodResult.MethodResultStatus.Success
 
@@ -1034,14 +1035,14 @@ Public Class ShippingCompany
                     myMethodResult = New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' Only a SqlException whose ErrorCode equals this constant is reported
+                    ' Only a SqlException whose Number equals this constant is reported
                     ' with the foreign-key constraint message; every other exception is
                     ' wrapped in the general delete error.
                     If TypeOf ex Is SqlException Then
 
-                        Const SqlErrorNumber_CannotDeleteDueToConstraint As Integer = -2146232060
+                        Const SqlErrorNumber_CannotDeleteDueToConstraint As Integer = 547
 
-                        If CType(ex, SqlException).ErrorCode = SqlErrorNumber_CannotDeleteDueToConstraint Then
+                        If CType(ex, SqlException).Number = SqlErrorNumber_CannotDeleteDueToConstraint Then
                             myMethodResult = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                             Return myMethodResult
                         End If

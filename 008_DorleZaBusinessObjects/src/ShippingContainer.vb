@@ -629,6 +629,7 @@ Public Class ShippingContainer
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim newId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = newId
                         If RecordExists(fArgs) Then
                             'Need to delete this record
                             EnforceDelete = True
@@ -860,7 +861,7 @@ Public Class ShippingContainer
                 If mSysArgs.DalvaVanProvider.DeleteRecord(
                     CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) _
                     Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     providerResult.Result = (IMethodResult.MethodResultStatus.Success)
                 Else
                     providerResult.Result = (IMethodResult.MethodResultStatus.ProviderFailure)
@@ -908,7 +909,7 @@ Public Class ShippingContainer
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
                     If TypeOf ex Is SqlClient.SqlException Then
-                        If DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -644,6 +644,7 @@ Public Class SohEdiExportFormat
                     For lp As Integer = 0 To unCheckedValues.Length - 1
                         Dim notCheckedNetworkId As Integer = CInt(unCheckedValues(lp))
                         .ClearFilterParameters()
+                        .Id = notCheckedNetworkId
                         If Me.RecordExists(filterArguments) Then
                             EnforceDelete = True
                             'Bulk save
@@ -870,7 +871,7 @@ Public Class SohEdiExportFormat
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
                     'everything went ok
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                     End If
 
                     methodResult.Result = IMethodResult.MethodResultStatus.Good
@@ -945,9 +946,9 @@ Public Class SohEdiExportFormat
 
                 Catch ex As Exception
 
-                    ' Only a SqlException with this ErrorCode gets the foreign-key style message;
+                    ' Only a SqlException with this Number gets the foreign-key style message;
                     ' every other failure gets the generic message below.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
+                    If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 
                     Return New MethodResult("Error Deleting 'Soh Edi Export Format' Record: " & ex.Message, ex)
                 End Try

@@ -466,7 +466,7 @@ Public Class StockTakeGroup
                     methodResult.Result = IMethodResult.MethodResultStatus.SystemError
                     Return methodResult
                 End If
-                If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                 methodResult.Result = IMethodResult.MethodResultStatus.Successful
                 Return methodResult
 
@@ -514,7 +514,7 @@ Public Class StockTakeGroup
 
                 Catch exp As System.Exception
 
-                    If TypeOf (exp) Is SqlClient.SqlException AndAlso CType(exp, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (exp) Is SqlClient.SqlException AndAlso CType(exp, SqlClient.SqlException).Number = 547 Then
                         ' This is "orphaned child" error. Foreign key constaint prevents 
                         ' deletion of a record with child rows.
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(exp.Message), exp)
@@ -1087,6 +1087,7 @@ Public Class StockTakeGroup
                     For row As Integer = 0 To unCheckedValues.Length - 1
                         val = CInt(unCheckedValues(row))
                         .ClearFilterParameters()
+                        .Id("=") = val
                         'check whether the entity exists
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True  'removes all records

@@ -740,7 +740,7 @@ Partial Public Class StorageType
         ' Web clients forward the delete together with the EnforceDelete flag. The local checks
         ' below do not run for them.
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rtnResult.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, ID)
+          If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Delete, value)
           rtnResult.Result = IMethodResult.MethodResultStatus.Success
         Else
           rtnResult.Result = IMethodResult.MethodResultStatus.Fail
@@ -792,7 +792,7 @@ Partial Public Class StorageType
         Catch ex As Exception
           ' SQL exceptions with this error code get the application's foreign-key message. Any
           ' other failure gets a generic message with the database text.
-          If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           Else
             Return New MethodResult("Error Deleting 'Storage Type' Record: " & ex.Message, ex)

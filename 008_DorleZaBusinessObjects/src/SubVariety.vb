@@ -626,6 +626,7 @@ Public Class SubVariety
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         value = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = value
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays set on this instance after the loop.
                             EnforceDelete = True
@@ -771,7 +772,7 @@ Public Class SubVariety
                 Dim webResult As IMethodResult = New MethodResult
                 With webResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
-                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         .Result = IMethodResult.MethodResultStatus.Successful
                     Else
                         .Result = IMethodResult.MethodResultStatus.DataFormatError
@@ -809,7 +810,7 @@ Public Class SubVariety
                         Dim sqlex As System.Data.SqlClient.SqlException = CType(ex, System.Data.SqlClient.SqlException)
                         ' SqlExceptions with this error code are reported through the foreign key
                         ' message builder. All other exceptions get the generic message below.
-                        If sqlex.ErrorCode = -2146232060 Then
+                        If sqlex.Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -494,6 +494,7 @@ Public Class SubVarietyGroup
             For iIdx = 0 To unCheckedValues.Length - 1
                 Dim iId As Integer = CInt(unCheckedValues(iIdx))
                 .ClearFilterParameters()
+                .Id("=") = iId
                 'Find it in the checked collection
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
@@ -661,7 +662,7 @@ Public Class SubVarietyGroup
                 ' Delete the record on the server
                 Dim methResult As New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, methResult.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.deleted, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.deleted, value)
                     methResult.Result = IMethodResult.MethodResultStatus.success
                 Else
                     methResult.Result = IMethodResult.MethodResultStatus.failure
@@ -704,7 +705,7 @@ Public Class SubVarietyGroup
             If TypeOf (ex) Is SqlException Then
                 ' Only this error code is turned into a foreign-key message; any other failure
                 ' returns the raw exception message.
-                If CType(ex, SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, SqlException).Number = 547 Then
                     Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

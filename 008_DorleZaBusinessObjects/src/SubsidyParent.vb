@@ -875,6 +875,7 @@ Imports Torvovia.Interfaces
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = unCheckedId
 
                         'If the record exists then delete it
                         If RecordExists(filterArgs) Then
@@ -1070,7 +1071,7 @@ Imports Torvovia.Interfaces
                 Dim providerResult As IMethodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.DeleteItem, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.DeleteItem, value)
                     End If
                     providerResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -1134,7 +1135,7 @@ Imports Torvovia.Interfaces
 
                 Catch ex As Exception
                     If TypeOf ex Is SqlClient.SqlException Then
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

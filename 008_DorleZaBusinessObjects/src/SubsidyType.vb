@@ -486,6 +486,7 @@ Public Class SubsidyType
       For i As Integer = 0 To unCheckedValues.Length - 1
         Dim manyId As Integer = CInt(unCheckedValues(i))
         .ClearFilterParameters()
+        .Id("=") = manyId
         If RecordExists(args) Then
           EnforceDelete = True
           Dim result1 As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)
@@ -659,7 +660,7 @@ Public Class SubsidyType
         ' local path.
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
           If broadCastEvents Then
-            Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+            Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           End If
           result.Result = IMethodResult.MethodResultStatus.Success
         Else
@@ -705,11 +706,11 @@ Public Class SubsidyType
       Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
     Catch ex As Exception
-      'SqlException errorcode -2146232060 is attempting to delete a record with related rows in another table which will not allow the 
+      'SqlException Number 547 is attempting to delete a record with related rows in another table which will not allow the 
       'foreign key constraint to be violated - the database will prevent it.  By detecting it here the user is given a sensible
       'message rather than the raw sql exception error.
       If TypeOf ex Is SqlException Then
-        If CType(ex, SqlException).ErrorCode = -2146232060 Then
+        If CType(ex, SqlException).Number = 547 Then
           Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
         End If
       End If

@@ -964,6 +964,7 @@ Public Class SundryCostType
                 Dim value As Integer = CInt(unCheckedValues(unCheckedCounter))
                 'Check delete
                 .ClearFilterParameters()
+                .Id = value
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -1245,7 +1246,7 @@ Public Class SundryCostType
             Case ISystemArguments.ClientTypeIndex.Legacy, ISystemArguments.ClientTypeIndex.Uses_Auth_Provider
                 Dim legacyResult As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, legacyResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     legacyResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     legacyResult.Result = IMethodResult.MethodResultStatus.Failed
@@ -1308,9 +1309,9 @@ Public Class SundryCostType
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
         Catch ex As Exception
-            ' Only a SqlException with this ErrorCode gets the foreign-key message. Every
+            ' Only a SqlException with this Number gets the foreign-key message. Every
             ' other exception is reported with its own message.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Return New MethodResult("Error Deleting 'Sundry Cost Type' Record: " & ex.Message, ex)
         End Try
 

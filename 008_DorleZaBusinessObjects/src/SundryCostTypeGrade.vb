@@ -582,6 +582,7 @@ Public Class SundryCostTypeGrade
         'Note set UnMark all leaves these records are to be deleted 
         Dim child_id As Integer = CInt(unCheckedValues(I))
         .ClearFilterParameters()
+        .Id = child_id
 
 				If RecordExists(filterArgs) Then
           Me.EnforceDelete = True
@@ -760,7 +761,7 @@ Public Class SundryCostTypeGrade
 
         Dim mthdResults As New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, mthdResults.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction._DELETED, Me.ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction._DELETED, value)
           mthdResults.Result = IMethodResult.MethodResultStatus.Success
         Else
           mthdResults.Result = IMethodResult.MethodResultStatus.Fail
@@ -810,7 +811,7 @@ Public Class SundryCostTypeGrade
       If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction._DELETED, value)
       Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 		Catch Ex As Exception
-			If TypeOf(Ex) Is SqlException AndAlso CType(Ex, SqlException).ErrorCode = &H80131904 Then
+			If TypeOf(Ex) Is SqlException AndAlso CType(Ex, SqlException).Number = 547 Then
 				Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(Ex.Message), Ex)
 			Else
 				Return New MethodResult("Error Deleting 'Sundry Cost Type Grade' Record: " & Ex.Message, Ex)

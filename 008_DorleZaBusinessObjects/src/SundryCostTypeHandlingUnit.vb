@@ -620,6 +620,7 @@ Public Class SundryCostTypeHandlingUnit
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim value As Integer = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id("=") = value
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim methodResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -787,7 +788,7 @@ Public Class SundryCostTypeHandlingUnit
 
                 Dim methodResult As New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     methodResult.Result = IMethodResult.MethodResultStatus.OK
                 Else
                     methodResult.Result = IMethodResult.MethodResultStatus.Failed
@@ -827,7 +828,7 @@ Public Class SundryCostTypeHandlingUnit
             Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.OK)
 
         Catch ex As Exception
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New Torvovia.Core.MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New Torvovia.Core.MethodResult("Error Deleting 'Sundry Cost Type Handling Unit' Record: " & ex.Message, ex)

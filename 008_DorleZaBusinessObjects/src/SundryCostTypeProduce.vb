@@ -532,6 +532,7 @@ Public Class SundryCostTypeProduce
                     For unChecked = 0 To unCheckedValues.Length - 1
                         checked = CInt(unCheckedValues(unChecked))
                         .ClearFilterParameters()
+                        .Id("=") = checked
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim res As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -668,7 +669,7 @@ Public Class SundryCostTypeProduce
                 res = New Torvovia.Core.MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, res.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     res.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -714,11 +715,11 @@ Public Class SundryCostTypeProduce
                     Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful)
                 Catch ex As Exception
 
-                    ' Only a SqlException with this ErrorCode is turned into the foreign-key
+                    ' Only a SqlException with this Number is turned into the foreign-key
                     ' message. Every other exception gets the generic delete message.
                     If TypeOf (ex) Is SqlClient.SqlException Then
                         Dim sex As SqlClient.SqlException = DirectCast(ex, SqlClient.SqlException)
-                        If sex.ErrorCode = -2146232060 Then
+                        If sex.Number = 547 Then
                             Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -155,6 +155,7 @@ Partial Public Class Supplier
                     For liLoop = 0 To unCheckedValues.Length - 1
                         Dim mi_ChildId = CInt(unCheckedValues(liLoop))
                         .ClearFilterParameters()
+                        .Id("=") = mi_ChildId
                         If RecordExists(lo_fa) Then
                             ' EnforceDelete is set before deleting. In DeleteRecord it makes rows
                             ' already past their DeletedDate be removed rather than skipped.
@@ -446,7 +447,7 @@ Partial Public Class Supplier
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, res.ErrorMessage) Then
                     If broadCastEvents Then
                         'Inform other users that an update has occured
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     res.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -499,9 +500,9 @@ Partial Public Class Supplier
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
                     Dim sqlErr = TryCast(ex, SqlException)
-                    ' Only a SqlException with this ErrorCode is worded through the foreign-key
+                    ' Only a SqlException with this Number is worded through the foreign-key
                     ' message helper. Any other error returns its own message.
-                    If sqlErr IsNot Nothing AndAlso sqlErr.ErrorCode = -2146232060 Then
+                    If sqlErr IsNot Nothing AndAlso sqlErr.Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Supplier' Record: " & ex.Message, ex)

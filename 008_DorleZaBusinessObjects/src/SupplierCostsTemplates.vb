@@ -610,6 +610,7 @@ Public Class SupplierCostsTemplates : Inherits BaseBusinessClass
                     For n As Integer = 0 To unCheckedValues.Length - 1
                         Dim value As Integer = CInt(unCheckedValues(n))
                         .ClearFilterParameters()
+                        .Id = value
 
 
                         If RecordExists(filterArgs) Then
@@ -773,7 +774,7 @@ Public Class SupplierCostsTemplates : Inherits BaseBusinessClass
 
                 If (mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, t.ErrorMessage)) Then
 
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 
 
                     t.Result = IMethodResult.MethodResultStatus.Successful
@@ -838,7 +839,7 @@ Public Class SupplierCostsTemplates : Inherits BaseBusinessClass
                 Catch ex As System.Exception
                     If (TypeOf ex Is SqlClient.SqlException) Then
 
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

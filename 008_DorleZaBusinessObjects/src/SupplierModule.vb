@@ -1102,6 +1102,7 @@ Public Class SupplierModule
 			' Check for Records against this parent object
 			' See if a Child Object Record Already Exists
 			myFA.ClearFilterParameters()
+			myFA.Id = unCheckedValue
 
 			If RecordExists(myFilterArguments) Then
 				' A Record Exists For This Combination, So Delete It 
@@ -1298,7 +1299,7 @@ Public Class SupplierModule
 			Dim result As New MethodResult
 			If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
 				If broadCastEvents Then
-					Broadcast(IObjectEvents.zalbeRexAction.zalbeRexActionDelete, ID)
+					Broadcast(IObjectEvents.zalbeRexAction.zalbeRexActionDelete, value)
 				End If
 				result.Result = IMethodResult.MethodResultStatus.Pass
 			Else
@@ -1369,7 +1370,7 @@ Public Class SupplierModule
 
 		Catch ex As Exception
 			If TypeOf ex Is SqlClient.SqlException Then
-				If DirectCast(ex, SqlClient.SqlException).ErrorCode = &H80131904 Then
+				If DirectCast(ex, SqlClient.SqlException).Number = 547 Then
 					Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 				End If
 			End If

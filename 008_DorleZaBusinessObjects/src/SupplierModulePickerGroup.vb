@@ -579,6 +579,7 @@ Public Class SupplierModulePickerGroup
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id = unCheckedId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays True on this instance afterwards, so it also
                             ' affects later DeleteRecord and DeleteRecordsBy calls made through
@@ -706,7 +707,7 @@ Public Class SupplierModulePickerGroup
             Case ISystemArguments.ClientTypeIndex.ASPDotNetNonServer, ISystemArguments.ClientTypeIndex.WebApplication
                 Dim mResult As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     mResult.Result = MethodResultStatus.Successful
                 Else
                     mResult.Result = MethodResultStatus.FailWithException
@@ -751,9 +752,9 @@ Public Class SupplierModulePickerGroup
 
             Return New MethodResult(MethodResultStatus.Successful)
         Catch ex As Exception
-            ' A SqlException carrying this ErrorCode is reported through the foreign-key message;
+            ' A SqlException carrying this Number is reported through the foreign-key message;
             ' any other exception gets the generic message.
-            If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Supplier Module Picker Group' Record: " & ex.Message, ex)

@@ -535,6 +535,7 @@ Public Class SupplierProductDeductionDefault
 					For i = 0 To unCheckedValues.Length - 1
 						nCheckedId = unCheckedValues(i)
 						.ClearFilterParameters()
+						.Id = nCheckedId
 						If Me.RecordExists(filterArgs) Then
 							EnforceDelete = True
 							Dim deleteMethod As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs,
@@ -669,7 +670,7 @@ Public Class SupplierProductDeductionDefault
 				Case ISystemArguments.ClientTypeIndex.WinForms, ISystemArguments.ClientTypeIndex.Internet
 					result = New MethodResult
 					If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-						If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+						If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 						result.Result = IMethodResult.MethodResultStatus.OK
 					Else
 						result.Result = IMethodResult.MethodResultStatus.UnknownError
@@ -722,9 +723,9 @@ Public Class SupplierProductDeductionDefault
 						Return New MethodResult(IMethodResult.MethodResultStatus.OK)
 					Catch ex As Exception
 						If TypeOf ex Is System.Data.SqlClient.SqlException Then
-							'	Convert SqlException ErrorCode into something more readable
+							'	Convert SqlException Number into something more readable
 							Dim sqlEx As System.Data.SqlClient.SqlException = CType(ex, System.Data.SqlClient.SqlException)
-							If sqlEx.ErrorCode = -2146232060 Then
+							If sqlEx.Number = 547 Then
 								Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 							End If
 						End If

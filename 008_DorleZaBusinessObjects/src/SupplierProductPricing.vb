@@ -753,6 +753,7 @@ Public Class SupplierProductPricing : Inherits BaseBusinessClass
                     For count = 0 To unCheckedValues.Length - 1
                         Dim checkedValue As Integer = unCheckedValues(count)
                         .ClearFilterParameters()
+                        .Id = checkedValue
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim result = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -981,7 +982,7 @@ Public Class SupplierProductPricing : Inherits BaseBusinessClass
                 ' The remote path passes EnforceDelete through to the provider.
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -1037,12 +1038,12 @@ Public Class SupplierProductPricing : Inherits BaseBusinessClass
 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' Only SqlExceptions with this ErrorCode get the message from
+                    ' Only SqlExceptions with this Number get the message from
                     ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the
                     ' generic text with the exception attached.
                     Dim sqlEx As SqlClient.SqlException = TryCast(ex, SqlException)
                     If sqlEx IsNot Nothing Then
-                        If sqlEx.ErrorCode = -2146232060 Then
+                        If sqlEx.Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -607,6 +607,7 @@ Public Class SupplierSpecificVariety
                     For i = 0 To unCheckedValues.Length - 1
                         Dim unCheckedValue As Integer = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id = unCheckedValue
                         If Me.RecordExists(filterArgs) Then
                             ' EnforceDelete stays set on this instance after the loop.
                             Me.EnforceDelete = True
@@ -770,7 +771,7 @@ Public Class SupplierSpecificVariety
 
                     mr = New MethodResult
                     If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mr.ErrorMessage) Then
-                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         mr.Result = IMethodResult.MethodResultStatus.Successful
                     Else
                         mr.Result = IMethodResult.MethodResultStatus.Unknown
@@ -809,7 +810,7 @@ Public Class SupplierSpecificVariety
                         If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     Catch e As Exception
-                        If TypeOf e Is SqlException AndAlso CType(e, SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf e Is SqlException AndAlso CType(e, SqlException).Number = 547 Then
                             Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(e.Message), e)
                         End If
                         Return New MethodResult("Error Deleting '" & ClassNameToText & "' Record: " & e.Message, e)

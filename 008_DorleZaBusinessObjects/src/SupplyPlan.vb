@@ -512,6 +512,7 @@ Public ReadOnly Property CreatedDateTime() As DateTime
                     For i = 0 To unCheckedValues.Length - 1
                         intCheckedValue = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = intCheckedValue
                         If Me.RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             myResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -724,7 +725,7 @@ Public ReadOnly Property CreatedDateTime() As DateTime
 
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, bResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
 
                     End If
                     bResult.Result = IMethodResult.MethodResultStatus.Success
@@ -771,9 +772,9 @@ Public ReadOnly Property CreatedDateTime() As DateTime
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' Only this ErrorCode gets the foreign-key wording. Every other exception is
+                    ' Only this Number gets the foreign-key wording. Every other exception is
                     ' returned with the generic delete message, and none is rethrown.
-                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Supply Plan' Record: " & ex.Message, ex)

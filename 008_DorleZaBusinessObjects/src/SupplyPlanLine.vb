@@ -1294,6 +1294,7 @@ Public Class SupplyPlanLine
       For iCnt As Int32 = 0 To (unCheckedValues.Length - 1)
         Dim iValue As Int32 = unCheckedValues(iCnt)
         .ClearFilterParameters()
+        .Id = iValue
 
         If RecordExists(args) Then
           EnforceDelete = True
@@ -1596,7 +1597,7 @@ Public Class SupplyPlanLine
       Case ISystemArguments.ClientTypeIndex.Dapper, ISystemArguments.ClientTypeIndex.WebClient
         Dim result2 As New MethodResult()
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result2.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           result2.Result = IMethodResult.MethodResultStatus.Success
         Else
           result2.Result = IMethodResult.MethodResultStatus.Failure
@@ -1662,8 +1663,7 @@ Public Class SupplyPlanLine
         Catch e As Exception
 
           If TypeOf e Is System.Data.SqlClient.SqlException Then
-            If DirectCast(e, System.Data.SqlClient.SqlException).ErrorCode =
-               -2146232060 Then
+            If DirectCast(e, System.Data.SqlClient.SqlException).Number = 547 Then
               Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(e.Message), e)
             End If
           End If

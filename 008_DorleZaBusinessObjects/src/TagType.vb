@@ -699,6 +699,7 @@ Public Class TagType
 
                         Dim currentWeighmentId = CInt(unCheckedValues(counter))
                         .ClearFilterParameters()
+                        .Id = currentWeighmentId
 
                         If RecordExists(filterArgs) Then
 
@@ -927,7 +928,7 @@ Public Class TagType
                 result = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) = True Then
                     If broadCastEvents = True Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -991,9 +992,9 @@ Public Class TagType
 
                 Catch ex As Exception
 
-                    ' A SqlException carrying this ErrorCode gets the shared foreign-key
+                    ' A SqlException carrying this Number gets the shared foreign-key
                     ' wording. Every other exception gets the generic delete message.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Tag Type' Record: " & ex.Message, ex)

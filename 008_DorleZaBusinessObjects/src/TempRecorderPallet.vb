@@ -521,6 +521,7 @@ Public Class TempRecorderPallet
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim intId As Integer = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id = intId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete is left True on this instance after the loop, which
                             ' changes later DeleteRecord and GetDeleteFilterArguments behaviour.
@@ -684,13 +685,13 @@ Public Class TempRecorderPallet
             Return New MethodResult(IMethodResult.MethodResultStatus.Warning, "Unable to delete " & ClassNameAsWords & " & record where TempRecorderPalletId has not been specified.")
         End If
         Select Case mSysArgs.ClientType
-            ' The remote path broadcasts the current object's ID, while the local path broadcasts
+            ' Both the remote and the local path broadcast
             ' the value passed in.
             Case ISystemArguments.ClientTypeIndex.MVC, ISystemArguments.ClientTypeIndex.Silverlight
                 ' Call the Dataprovider to perform the work
                 Dim myMethodResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, EnforceDelete, myMethodResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, [ID])
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     myMethodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
                     myMethodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.UserDefinedWarning
@@ -737,7 +738,7 @@ Public Class TempRecorderPallet
                 Catch ex As Exception
                     ' SqlExceptions with this error code get a foreign key message built from the
                     ' server text. All other exceptions get a generic message.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Temp Recorder Pallet' Record: " & ex.Message, ex)

@@ -551,6 +551,7 @@ Partial Public Class TemperatureSet
             relatedKey = CType(unCheckedValues(i), Integer)
 
             .ClearFilterParameters()
+            .Id = relatedKey
 
             If RecordExists(filterArgs) Then
 
@@ -757,7 +758,7 @@ Partial Public Class TemperatureSet
         result = New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) = True Then
 
-          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.objDeleted, ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.objDeleted, value)
           result.Result = IMethodResult.MethodResultStatus.Success
 
         Else
@@ -815,7 +816,7 @@ Partial Public Class TemperatureSet
           ' SQL errors with this error code are reported through the foreign key message. Any
           ' other failure gets the generic message with the exception text.
           If TypeOf ex Is SqlClient.SqlException Then
-            If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If CType(ex, SqlClient.SqlException).Number = 547 Then
               Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
           End If

@@ -562,6 +562,8 @@ Inherits BaseBusinessClass
             Dim iChildId = CInt(unCheckedValues(iUnChecked))
 
             .ClearFilterParameters()
+            .TemperatureSetId("=") = iParentId
+            .TemperatureTypeId("=") = iChildId
 
             'Now Look for Existing Record in table
             If RecordExists(filterArgs) Then
@@ -766,7 +768,7 @@ Inherits BaseBusinessClass
         Dim methodResult = New MethodResult
 
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+          If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           methodResult.Result = IMethodResult.MethodResultStatus.Successful
         Else
           methodResult.Result = IMethodResult.MethodResultStatus.DatabaseError
@@ -830,7 +832,7 @@ Inherits BaseBusinessClass
 
           ' Only SqlExceptions carrying this error code get the foreign-key message. Any other
           ' failure is reported with its own message.
-          If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+          If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
           Else
             Return New MethodResult("Error Deleting 'Temperature Set To Temperature Type' Record: " & ex.Message, ex)

@@ -712,6 +712,7 @@ Public Class TemplateGraderSetup
                     For i = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Int32 = CType(unCheckedValues(i), Int32)
                         .ClearFilterParameters()
+                        .Id = unCheckedId
                         If RecordExists(x) Then
                             Me.EnforceDelete = True
                             Dim deleteResult As IMethodResult = Me.DeleteRecordsByFilterArguments(x, False, True)
@@ -978,7 +979,7 @@ Public Class TemplateGraderSetup
                 With sm
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.delete, ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                         End If
                         .Result = IMethodResult.MethodResultStatus.Success
                     Else
@@ -1033,9 +1034,9 @@ Public Class TemplateGraderSetup
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is reported through the foreign-key
+                    ' A SqlException with this Number is reported through the foreign-key
                     ' constraint message. Other exceptions get the generic delete message.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Template Grader Setup' Record: " & ex.Message, ex)

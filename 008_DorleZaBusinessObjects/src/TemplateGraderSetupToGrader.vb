@@ -523,6 +523,8 @@ Public Class TemplateGraderSetupToGrader
                 DoWhenDeleted = unCheckedValues(i)
 
                 .ClearFilterParameters()
+                .TemplateGraderSetupId("=") = lParentId
+                .GraderId("=") = DoWhenDeleted
                 If RecordExists(fArgs) Then
 
                     ' EnforceDelete stays True on this instance after the loop, so later
@@ -688,7 +690,7 @@ Public Class TemplateGraderSetupToGrader
                 Dim clientValidationResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, clientValidationResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
                     End If
                     clientValidationResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -746,9 +748,9 @@ Public Class TemplateGraderSetupToGrader
             result = New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
-            ' A SqlException with this ErrorCode is passed to the foreign-key message builder.
+            ' A SqlException with this Number is passed to the foreign-key message builder.
             ' Every other exception gets the generic delete message.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 result = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 result = New MethodResult("Error Deleting 'Template Grader Setup To Grader' Record: " & ex.Message, ex)

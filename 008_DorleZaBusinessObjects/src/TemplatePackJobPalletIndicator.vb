@@ -471,6 +471,7 @@ Public Class TemplatePackJobPalletIndicator
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim iCheckedId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = iCheckedId
 
                         If RecordExists(FilterArgs) Then
                             'the record is being unchecked so delete it 
@@ -614,7 +615,7 @@ Public Class TemplatePackJobPalletIndicator
                     Dim rResultData = New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rResultData.ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.DeleteAction, Me.ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.DeleteAction, value)
                         End If
                         rResultData.Result = IMethodResult.MethodResultStatus.Success
                     Else
@@ -674,7 +675,7 @@ Public Class TemplatePackJobPalletIndicator
                         ' Only SqlExceptions with this error code are reported with the
                         ' foreign-key message. Every other exception gets the general delete
                         ' message.
-                        If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
                             'this is a foreign key violation from SQL Server
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         Else

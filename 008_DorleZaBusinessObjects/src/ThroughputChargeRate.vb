@@ -596,6 +596,7 @@ Public Class ThroughputChargeRate
             For i = 0 To unCheckedValues.Length - 1
                 Dim uncheckedValue As Integer = unCheckedValues(i)
                 .ClearFilterParameters()
+                .Id = uncheckedValue
                 If RecordExists(defaultFilters) Then
                     ' delete the record ! 
 
@@ -767,7 +768,7 @@ Public Class ThroughputChargeRate
                 Dim providerResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, providerResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.DeleteItem, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.DeleteItem, value)
                     End If
                     providerResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -822,10 +823,10 @@ Public Class ThroughputChargeRate
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
-            ' Only a SqlException with this ErrorCode is turned into the foreign-key message.
+            ' Only a SqlException with this Number is turned into the foreign-key message.
             ' Every other exception returns the generic delete error with the exception
             ' attached.
-            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Throughput Charge Rate' Record: " + ex.Message, ex)

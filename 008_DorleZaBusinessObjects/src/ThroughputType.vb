@@ -486,6 +486,7 @@ Public Class ThroughputType
                     For count = 0 To unCheckedValues.Length - 1
                         secondId = CType(unCheckedValues(count), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = secondId
                         If RecordExists(existingArgs) Then
                             'remove
                             EnforceDelete = True
@@ -639,7 +640,7 @@ Public Class ThroughputType
             Case ISystemArguments.ClientTypeIndex.Desktop, ISystemArguments.ClientTypeIndex.Web
                 Dim weResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, weResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                     weResult.Result = IMethodResult.MethodResultStatus.SUCCESS
                 Else
                     weResult.Result = IMethodResult.MethodResultStatus.PROCESS_ERROR
@@ -684,10 +685,10 @@ Public Class ThroughputType
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is reported through the shared foreign
+                    ' A SqlException with this Number is reported through the shared foreign
                     ' key constraint message. Any other failure gets the generic delete message
                     ' with the exception text.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Throughput Type' Record: " & ex.Message, ex)

@@ -816,6 +816,7 @@ Partial Public Class ThroughputTypeComponentRate
                         'Delete the record if it exists
                         Dim value As Integer = CInt(unCheckedValues(n))
                         .ClearFilterParameters()
+                        .Id("=") = value
 
                         If Me.RecordExists(filterArguments) Then
                             ' EnforceDelete stays set on this object after the call, so it also
@@ -1019,7 +1020,7 @@ Partial Public Class ThroughputTypeComponentRate
                 '-----------------------------------------------------------------------------
                 Dim res As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, res.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     res.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     res.Result = IMethodResult.MethodResultStatus.DatabaseError
@@ -1066,10 +1067,10 @@ Partial Public Class ThroughputTypeComponentRate
                     End If
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' A SqlException carrying this ErrorCode is turned into the foreign-key
+                    ' A SqlException carrying this Number is turned into the foreign-key
                     ' message built by CoreApplication. Every other exception gets the generic
                     ' delete message. Both keep the exception.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         result = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         result = New MethodResult("Error Deleting 'Throughput Type Component Rate' Record: " & ex.Message, ex)

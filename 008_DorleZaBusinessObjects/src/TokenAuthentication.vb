@@ -706,8 +706,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
         Dim obj1Id As Integer
         ' The parent ID and each checked or unchecked value are read into obj1Id. The filter
-        ' cleared inside each loop is what RecordExists and DeleteRecordsByFilterArguments
-        ' receive.
+        ' is cleared inside each loop; the unchecked loop then sets its Id to obj1Id.
         obj1Id = parentId
         Dim FilterArgs As New FilterArguments
         With FilterArgs
@@ -727,6 +726,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             For currentIndex As Integer = 0 To unCheckedValues.Length - 1
                 obj1Id = unCheckedValues(currentIndex)
                 .ClearFilterParameters()
+                .Id = obj1Id
 
                 If RecordExists(FilterArgs) Then
                     ' EnforceDelete is set on this object before the delete and is not reset
@@ -894,7 +894,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                     Dim methodResult As New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.OnDeleted, ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.OnDeleted, value)
                         End If
                         methodResult.Result = IMethodResult.MethodResultStatus.Succeeded
                     Else
@@ -909,10 +909,10 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                 currentResult = OpenRecord(value)
                 ' A DeletedDate before the server date counts as already deleted, and success is
                 ' returned without touching the row. EnforceDelete bypasses this step.
-                If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
-                    Return New MethodResult(IMethodResult.MethodResultStatus.Succeeded)
-                ElseIf currentResult.Result <> IMethodResult.MethodResultStatus.Succeeded Then
+                If currentResult.Result <> IMethodResult.MethodResultStatus.Succeeded Then
                     Return currentResult
+                ElseIf (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
+                    Return New MethodResult(IMethodResult.MethodResultStatus.Succeeded)
                 End If
 
                 ' ignoreWarnings is always passed as True here, so warnings from DeleteRecordOK
@@ -949,7 +949,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                     Return New MethodResult(IMethodResult.MethodResultStatus.Succeeded)
                 End With
             Catch ex As Exception
-				If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+				If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
 					Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 				End If
 

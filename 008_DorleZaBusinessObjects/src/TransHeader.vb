@@ -640,6 +640,7 @@ Public Class TransHeader
             For i = 0 To unCheckedValues.Length - 1
                 value = CType(unCheckedValues(i), Integer)
                 .ClearFilterParameters()
+                .Id = value
 
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
@@ -805,7 +806,7 @@ Public Class TransHeader
                 Dim objResult As IMethodResult = New MethodResult()
                 Dim bReturnValue As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, objResult.ErrorMessage)
                 If bReturnValue Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, value)
                     objResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     objResult.Result = IMethodResult.MethodResultStatus.DBConcurrencyError
@@ -851,9 +852,9 @@ Public Class TransHeader
             Return New MethodResult(MethodResultStatus.Success)
 
         Catch ex As Exception
-            ' A SqlException with this ErrorCode gets the foreign-key wording from
+            ' A SqlException with this Number gets the foreign-key wording from
             ' CoreApplication. Every other exception gets the generic message with ex.Message.
-            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
 
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else

@@ -199,9 +199,9 @@ Partial Public Class TransPack
                 'IMPORTANT : When adding calls to WinApps & Wep Service make sure ignoreWarnings = True and that all error and warning messages are passed back to the calling client
                 Dim res As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, res.ErrorMessage) Then
-                    ' This path broadcasts ID. The local path below broadcasts the value passed
+                    ' This path, like the local path below, broadcasts the value passed
                     ' in.
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeletedRecord, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeletedRecord, value)
                     res.Result = IMethodResult.MethodResultStatus.Complete
                 Else
                     res.Result = IMethodResult.MethodResultStatus.Error
@@ -249,7 +249,7 @@ Partial Public Class TransPack
                 Catch ex As Exception
                     ' A SqlException with this error code is turned into the application's
                     ' foreign-key message. Every other exception is reported with its raw message.
-                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Trans Pack' Record: " & ex.Message, ex)

@@ -1053,6 +1053,7 @@ Public Class TransPackagingMaterialInventory
                     For n As Integer = 0 To unCheckedValues.Length - 1
                         Dim refId As Integer = CInt(unCheckedValues(n))
                         .ClearFilterParameters()
+                        .Id("=") = refId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete is set on this object and stays set after the method
                             ' returns, so later deletes through this instance are enforced too.
@@ -1345,7 +1346,7 @@ Public Class TransPackagingMaterialInventory
                 Dim resultStatus As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, resultStatus.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     End If
                     resultStatus.Result = IMethodResult.MethodResultStatus.Pass
                 Else
@@ -1397,10 +1398,10 @@ Public Class TransPackagingMaterialInventory
                     Return New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Pass)
 
                 Catch ex As System.Data.SqlClient.SqlException
-                    ' An SqlException with this ErrorCode is turned into the foreign-key
+                    ' An SqlException with this Number is turned into the foreign-key
                     ' constraint message. Any other SqlException returns the generic deletion text
                     ' with the server message appended.
-                    If ex.ErrorCode = -2146232060 Then
+                    If ex.Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'Trans Packaging Material Inventory' Record: " & ex.Message, ex)

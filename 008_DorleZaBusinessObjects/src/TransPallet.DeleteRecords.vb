@@ -155,9 +155,9 @@ Partial Public Class TransPallet
                 Dim myMethodResult As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myMethodResult.ErrorMessage) Then
                     If broadCastEvents = True Then
-                        ' This branch broadcasts this object's ID, while the direct branch
+                        ' This branch, like the direct branch,
                         ' broadcasts the value passed in.
-                        Broadcast(IObjectEvents.zalbeRexAction.rs_Action_Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.rs_Action_Delete, value)
                     End If
                     myMethodResult.Result = MethodResultStatus.Successful
                 Else
@@ -213,10 +213,10 @@ Partial Public Class TransPallet
                 Catch ex As Exception
                     Dim sqlEx As SqlException = TryCast(ex, SqlException)
                     If TypeOf ex Is SqlException Then
-                        ' A SqlException with this ErrorCode gets the foreign-key wording. Every
+                        ' A SqlException with this Number gets the foreign-key wording. Every
                         ' other exception gets the generic message below with the original
                         ' exception attached.
-                        If sqlEx.ErrorCode = -2146232060 Then
+                        If sqlEx.Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

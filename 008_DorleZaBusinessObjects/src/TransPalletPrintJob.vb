@@ -674,6 +674,7 @@ Public Class TransPalletPrintJob
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim id2 As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id = id2
                 If Me.RecordExists(filterArgs) Then
                     Me.EnforceDelete = True
                     Dim retStatus As Torvovia.Interfaces.IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -850,7 +851,7 @@ Public Class TransPalletPrintJob
                 retStatus = New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, retStatus.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     End If
                     retStatus.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -899,7 +900,7 @@ Public Class TransPalletPrintJob
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                 Catch e As Exception
-                    If TypeOf e Is SqlClient.SqlException AndAlso DirectCast(e, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf e Is SqlClient.SqlException AndAlso DirectCast(e, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(e.Message), e)
                     Else
                         Return New MethodResult("Error Deleting 'Trans Pallet Print Job' Record: " & e.Message, e)

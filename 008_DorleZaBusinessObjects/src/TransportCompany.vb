@@ -1079,6 +1079,7 @@ Public Class TransportCompany
                     For unCheckedIndex As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CInt(unCheckedValues(unCheckedIndex))
                         .ClearFilterParameters()
+                        .Id("=") = unCheckedId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays set on this instance after the loop, so later
                             ' deletes through the same object are forced as well.
@@ -1288,13 +1289,13 @@ Public Class TransportCompany
 
         Select Case mSysArgs.ClientType
             ' Local and Remote clients hand the delete, including the EnforceDelete flag, to the
-            ' data provider. On this path the broadcast sends Me.ID, while the direct path
-            ' broadcasts the value passed in.
+            ' data provider. On this path the broadcast sends the value passed in, as does the
+            ' direct path.
             Case ISystemArguments.ClientTypeIndex.Local, ISystemArguments.ClientTypeIndex.Remote
                 Dim myResult As IMethodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, myResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     myResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -1360,10 +1361,10 @@ Public Class TransportCompany
         Catch ex As Exception
             If TypeOf ex Is SqlException Then
                 Dim sqlErr As SqlException = CType(ex, SqlException)
-                ' A SqlException carrying this ErrorCode is reported through the foreign-key
+                ' A SqlException carrying this Number is reported through the foreign-key
                 ' message builder. Any other exception, including other SQL errors, gets the
                 ' generic delete message with the exception attached.
-                If sqlErr.ErrorCode = -2146232060 Then
+                If sqlErr.Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -636,6 +636,7 @@ Public Class TruckLoadDocumentPrint
                         Dim iId As Integer = CInt(unCheckedValues(i))
 
                         .ClearFilterParameters()
+                        .Id("=") = iId
 
                         If Me.RecordExists(fa) Then
 
@@ -841,7 +842,7 @@ Public Class TruckLoadDocumentPrint
                 Dim result As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.RecordDeleted, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -906,7 +907,7 @@ Public Class TruckLoadDocumentPrint
                     ' SQL Server errors matching this code are turned into a foreign-key message
                     ' built from the exception text. Any other failure becomes a general delete
                     ' error.
-                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = &H80131904 Then
+                    If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Dim msg As String = CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message)
                         Return New MethodResult(msg, ex)
                     Else

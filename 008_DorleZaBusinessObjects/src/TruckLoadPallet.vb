@@ -896,6 +896,7 @@ Public Class TruckLoadPallet
                     For index = 0 To unCheckedValues.Length - 1
                         Dim replyID As Integer = CType(unCheckedValues(index), Integer)
                         .ClearFilterParameters()
+                        .Id = replyID
                         ' Remove check box untick record (only if it currently exists)
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
@@ -1072,7 +1073,7 @@ Public Class TruckLoadPallet
                 Dim result As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.saActionDelete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.saActionDelete, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Successful
                 Else
@@ -1123,7 +1124,7 @@ Public Class TruckLoadPallet
                         ' SQL errors with this error code get the foreign-key constraint message.
                         ' Any other failure, SQL or not, falls through to the generic delete
                         ' message below.
-                        If sqlEx.ErrorCode = -2146232060 Then
+                        If sqlEx.Number = 547 Then
                             Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

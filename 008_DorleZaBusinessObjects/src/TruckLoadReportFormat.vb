@@ -575,6 +575,7 @@ Public Class TruckLoadReportFormat
             For i As Integer = 0 To unCheckedValues.Length - 1
                 checkedItemId = unCheckedValues(i)
                 .ClearFilterParameters()
+                .Id = checkedItemId
 
                 If RecordExists(filterArguments) Then
                     EnforceDelete = True
@@ -761,7 +762,7 @@ Public Class TruckLoadReportFormat
             Case ISystemArguments.ClientTypeIndex.UseProgrammingInterfaces, ISystemArguments.ClientTypeIndex.Web
                 Dim result As IMethodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.delete, value)
                     result.Result = IMethodResult.MethodResultStatus.success
                 Else
                     result.Result = IMethodResult.MethodResultStatus.fail
@@ -808,7 +809,7 @@ Public Class TruckLoadReportFormat
             Return New MethodResult(IMethodResult.MethodResultStatus.success)
 
         Catch ex As Exception
-            If TypeOf (ex) Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+            If TypeOf (ex) Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Truck Load Report Format' Record: " & ex.Message, ex)

@@ -486,6 +486,7 @@ Public Class UnitOfMeasure
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim label As Integer = CType(unCheckedValues(i), Integer)
                 .ClearFilterParameters()
+                .Id("=") = label
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -664,7 +665,7 @@ Public Class UnitOfMeasure
                 Dim providerResult As New Torvovia.Core.MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     providerResult.Result = IMethodResult.MethodResultStatus.Ok
                 Else
@@ -719,7 +720,7 @@ Public Class UnitOfMeasure
             Return New MethodResult(IMethodResult.MethodResultStatus.Ok)
         Catch ex As Exception
             'check for foreign key constraint errors
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
             Return New MethodResult("Error Deleting 'Unit Of Measure' Record: " & ex.Message, ex)

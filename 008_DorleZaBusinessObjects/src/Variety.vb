@@ -710,6 +710,7 @@ Public Class Variety
             For iRecIndex = 0 To unCheckedValues.Length - 1
                 currentUnCheckedValue = CType(unCheckedValues(iRecIndex), Integer)
                 .ClearFilterParameters()
+                .Id = currentUnCheckedValue
                 If RecordExists(FilterArgs) Then
                     EnforceDelete = True
                     Result = DeleteRecordsByFilterArguments(FilterArgs, False, True)
@@ -862,7 +863,7 @@ Public Class Variety
                 Dim r As New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, r.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     r.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -907,10 +908,10 @@ Public Class Variety
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
             If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                ' SqlExceptions with this ErrorCode get their message rebuilt by
+                ' SqlExceptions with this Number get their message rebuilt by
                 ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the generic
                 ' prefix below.
-                If CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

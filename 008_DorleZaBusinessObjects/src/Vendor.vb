@@ -657,7 +657,7 @@ Public Class Vendor
                 Dim statusMethodResult As IMethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, statusMethodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     statusMethodResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
@@ -716,7 +716,7 @@ Public Class Vendor
         Catch ex As Exception
             If (TypeOf (ex) Is SqlClient.SqlException) Then
                 'Check if exception is caused by a forign key constraint violation
-                If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                If CType(ex, SqlClient.SqlException).Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

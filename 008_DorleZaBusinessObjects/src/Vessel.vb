@@ -430,6 +430,7 @@ Public Class Vessel
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim currentVesselId As Integer = unCheckedValues(i)
                 .ClearFilterParameters()
+                .Id = currentVesselId
                 If RecordExists(args) Then
                     'Delete
                     EnforceDelete = True
@@ -605,7 +606,7 @@ Public Class Vessel
             Case ISystemArguments.ClientTypeIndex.RadWSC, ISystemArguments.ClientTypeIndex.RadWSCSingleTon
                 Dim returnObject As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, returnObject.ErrorMessage) Then
-                    If BroadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeletedRecord, Me.ID)
+                    If BroadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeletedRecord, value)
                     returnObject.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     returnObject.Result = IMethodResult.MethodResultStatus.Failed
@@ -649,9 +650,9 @@ Public Class Vessel
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
         Catch ex As Exception
-            ' SQL errors with this error code are reported through the foreign key message
+            ' SQL errors with this error number are reported through the foreign key message
             ' helper. Every other exception gets a generic message carrying ex.Message.
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = &H80131904 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Vessel' Record: " & ex.Message, ex)

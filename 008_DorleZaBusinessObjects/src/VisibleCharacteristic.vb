@@ -872,7 +872,7 @@ Public Class VisibleCharacteristic
                 Dim syncActionMethodResult As New Torvovia.Core.MethodResult
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, syncActionMethodResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, Me.ID)
+                    If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, value)
                     syncActionMethodResult.Result = IMethodResult.MethodResultStatus.OK
                 Else
                     'V3.07 An error indicates a serious issue that needs further investigation
@@ -932,11 +932,11 @@ Public Class VisibleCharacteristic
 
                 Catch ex As Exception
 
-                    'SQL 2008 has given me a new special error code for a foreign key error now '-2146232060'
+                    '547 is SQL Server's error number for a foreign key error
                     If TypeOf (ex) Is SqlClient.SqlException Then
                         ' Only this error code is turned into the foreign-key message; every other
                         ' exception gets the generic delete message.
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

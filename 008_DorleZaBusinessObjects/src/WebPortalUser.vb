@@ -563,6 +563,7 @@ Imports Torvovia.Interfaces
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id = unCheckedId
                         If Me.RecordExists(fltArgs) Then
                             'Record exists, so delete it
                             Me.EnforceDelete = True
@@ -738,7 +739,7 @@ Imports Torvovia.Interfaces
 
                 rslt = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, rslt.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     rslt.Result = IMethodResult.MethodResultStatus.SUCCESS
                 Else
                     rslt.Result = IMethodResult.MethodResultStatus.FailedToSaveOnServer
@@ -787,7 +788,7 @@ Imports Torvovia.Interfaces
             rslt = New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
 
         Catch ex As Exception
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 rslt = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 rslt = New MethodResult("Error Deleting 'Web Portal User' Record: " & ex.Message, ex)

@@ -634,6 +634,7 @@ Public Class WriteOffPack
           For L = 0 To unCheckedValues.Length - 1
             intId = CInt(unCheckedValues(L))
             .ClearFilterParameters()
+            .Id = intId
 
             If Me.RecordExists(parms) Then
               Me.EnforceDelete = True
@@ -849,7 +850,7 @@ Public Class WriteOffPack
       Case ISystemArguments.ClientTypeIndex.Classic, ISystemArguments.ClientTypeIndex.MTS
         Dim MR As New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, MR.ErrorMessage) Then
-          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+          If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
           MR.Result = IMethodResult.MethodResultStatus.Success
         Else
           MR.Result = IMethodResult.MethodResultStatus.Exception
@@ -890,8 +891,8 @@ Public Class WriteOffPack
           End With
 
         Catch ex As Exception
-          'Check for specific constraint exceptions:  e.g. #2146232060 = A Foreign Key Constraint Fails.
-          If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+          'Check for specific constraint exceptions:  e.g. #547 = A Foreign Key Constraint Fails.
+          If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlException).Number = 547 Then
             Return (New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex))
           End If
           Return (New Torvovia.Core.MethodResult("Error Deleting 'Write Off Pack' Record: " & ex.Message, ex))

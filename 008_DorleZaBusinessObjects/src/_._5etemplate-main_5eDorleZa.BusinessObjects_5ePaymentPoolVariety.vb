@@ -668,6 +668,7 @@ Public Class PaymentPoolVariety
                     For i As Integer = 0 To (unCheckedValues.Length - 1)
                         lngItemKey = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .Id("=") = lngItemKey
                         If RecordExists(filter) Then
                             ' Enforce the delete to bypass any built in deleting rules
                             EnforceDelete = True
@@ -828,7 +829,7 @@ Public Class PaymentPoolVariety
 
                 lngReturn = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, lngReturn.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, ID)
+                    If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     lngReturn.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     lngReturn.Result = IMethodResult.MethodResultStatus.DatabaseError
@@ -887,7 +888,7 @@ Public Class PaymentPoolVariety
                     ' Only a SqlException is checked for the constraint case. Every other
                     ' exception gets the general message below.
                     If TypeOf (ex) Is SqlClient.SqlException Then
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             ' This is a Foreign Key constraint failure
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If

@@ -695,6 +695,7 @@ Public Class PackrunProcessingType : Inherits BaseBusinessClass
             For n = 0 To unCheckedValues.Length - 1
                 value2 = unCheckedValues(n)
                 .ClearFilterParameters()
+                .Id = value2
 
                 If Not RecordExists(filterArgs) Then Continue For
                 Me.EnforceDelete = True
@@ -878,7 +879,7 @@ Public Class PackrunProcessingType : Inherits BaseBusinessClass
 
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mr.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.Delete, Me.ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
                     mr.Result = IMethodResult.MethodResultStatus.SystemSuccess
                 Else
@@ -934,7 +935,7 @@ Public Class PackrunProcessingType : Inherits BaseBusinessClass
                 ' SQL errors with this code get the message built by
                 ' CreateForeignKeyConstraintErrorMessage. All other errors get the generic text
                 ' below.
-                If CType(ex, SqlException).ErrorCode = -2146232060 Then Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
+                If CType(ex, SqlException).Number = 547 Then Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
 
             Return New MethodResult("Error Deleting '" & "Packrun Processing Type" & "' Record: " & ex.Message, ex)

@@ -942,7 +942,7 @@ Partial Public Class AppLog
       Case ISystemArguments.ClientTypeIndex.Application, ISystemArguments.ClientTypeIndex.ApplicationWebservice
         Dim result As IMethodResult = New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(DirectCast(Me, IDataObject), value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(action, Me.ID)
+          If broadCastEvents Then Broadcast(action, value)
           result.Result = IMethodResult.MethodResultStatus.Success
         Else
           result.Result = IMethodResult.MethodResultStatus.UnexpectedError
@@ -982,10 +982,10 @@ Partial Public Class AppLog
       Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
     Catch ex As Exception
-      ' A SqlException with this ErrorCode is turned into the foreign-key constraint message; any
+      ' A SqlException with this Number is turned into the foreign-key constraint message; any
       ' other failure gets the generic message.
       If TypeOf ex Is SqlException AndAlso
-       DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+       DirectCast(ex, SqlException).Number = 547 Then
 
         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
       End If

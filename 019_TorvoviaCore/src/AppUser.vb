@@ -922,7 +922,7 @@ Partial Public Class AppUser
             Case ISystemArguments.ClientTypeIndex.Web, ISystemArguments.ClientTypeIndex.REST
                 returnValue = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, returnValue.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(eAuditAction, ID)
+                    If broadCastEvents Then Broadcast(eAuditAction, value)
                     returnValue.Result = MethodResultStatus.Successful
                 Else
                     returnValue.Result = MethodResultStatus.NotSpecified
@@ -984,9 +984,9 @@ Partial Public Class AppUser
 
                     Return (New MethodResult(MethodResultStatus.Successful))
                 Catch ex As System.Exception
-                    ' Only a SqlException with this ErrorCode is reported through the
+                    ' Only a SqlException with this Number is reported through the
                     ' foreign-key message. Every other error gets a generic delete message.
-                    If (TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060) Then
+                    If (TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547) Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     Else
                         Return New MethodResult("Error Deleting 'App User' Record: " & ex.Message, ex)

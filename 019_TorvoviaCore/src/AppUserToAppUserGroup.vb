@@ -666,7 +666,7 @@ Partial Public Class AppUserToAppUserGroup
                 Dim mr As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mr.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(soAction, Me.ID)
+                        Me.Broadcast(soAction, value)
                     End If
                     mr.Result = IMethodResult.MethodResultStatus.Complete
                 Else
@@ -702,13 +702,12 @@ Partial Public Class AppUserToAppUserGroup
             Me.RecordIsDeleted = True
             DeleteRecordAudit()
             If broadCastEvents Then
-                ' The local path broadcasts the requested key, while the remote path
-                ' broadcasts Me.ID.
+                ' The local path broadcasts the requested key, as does the remote path.
                 Broadcast(soAction, value)
             End If
             Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
         Catch ex As System.Data.SqlClient.SqlException
-            If ex.ErrorCode = &H80131904 Then
+            If ex.Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'App User To App User Group' Record: " & ex.Message, ex)

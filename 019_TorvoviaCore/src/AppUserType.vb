@@ -590,7 +590,7 @@ Imports System.ComponentModel.DataAnnotations
 				Dim myMethodResult As New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, myMethodResult.ErrorMessage) Then
 					If broadCastEvents Then
-						Me.Broadcast(mSoftAction, Me.ID)
+						Me.Broadcast(mSoftAction, value)
 					End If
 					myMethodResult.Result = IMethodResult.MethodResultStatus.Valid
 				Else
@@ -607,11 +607,11 @@ Imports System.ComponentModel.DataAnnotations
 					_methodResult = Me.OpenRecord(value)
 					' A record whose deleted date is already before the server date is reported as
 					' deleted without changes, unless EnforceDelete is set.
-					If Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Me.EnforceDelete = False Then
+					If _methodResult.Result <> IMethodResult.MethodResultStatus.Valid Then
+						Return _methodResult
+					ElseIf Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Me.EnforceDelete = False Then
 						' Cannot delete a deleted record
 						Return New MethodResult(IMethodResult.MethodResultStatus.Valid)
-					ElseIf _methodResult.Result <> IMethodResult.MethodResultStatus.Valid Then
-						Return _methodResult
 					End If
 
 
@@ -651,7 +651,7 @@ Imports System.ComponentModel.DataAnnotations
 					Return New MethodResult(IMethodResult.MethodResultStatus.Valid)
 
 				Catch ex As Exception
-					If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+					If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					Else
 						Return New MethodResult("Error Deleting 'App User Type' Record: " & ex.Message, ex)

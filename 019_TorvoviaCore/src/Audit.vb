@@ -548,6 +548,7 @@ Partial Public Class Audit
 
 						'Ensure record is not in database for unchecked values
 						.ClearFilterParameters()
+						.Id = value
 						If RecordExists(filterArgs) = True Then
 							EnforceDelete = True
 							Dim myMethodResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -728,7 +729,7 @@ Partial Public Class Audit
 				deleteCheck = New MethodResult()
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, deleteCheck.ErrorMessage) Then
 					If broadCastEvents Then
-						Broadcast(IObjectEvents.zalbeRexAction.Deleted, ID)
+						Broadcast(IObjectEvents.zalbeRexAction.Deleted, value)
 					End If
 					deleteCheck.Result = IMethodResult.MethodResultStatus.Success
 				Else
@@ -775,7 +776,7 @@ Partial Public Class Audit
 			Dim mySqlException As SqlClient.SqlException
 			If TypeOf myException Is SqlClient.SqlException Then
 				mySqlException = CType(myException, SqlClient.SqlException)
-				If mySqlException.ErrorCode = -2146232060 Then
+				If mySqlException.Number = 547 Then
 					Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(myException.Message), myException)
 				End If
 			End If

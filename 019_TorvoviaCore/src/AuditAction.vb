@@ -486,7 +486,7 @@ Private Const LIST_SQL_ORDER_BY As String = " ORDER BY AuditActionName"
                 result = New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
                     If broadCastEvents Then
-                        Me.Broadcast(action, Me.ID)
+                        Me.Broadcast(action, value)
                     End If
                     result.Result = IMethodResult.MethodResultStatus.Ok
                 Else
@@ -538,7 +538,7 @@ Private Const LIST_SQL_ORDER_BY As String = " ORDER BY AuditActionName"
                     Return New MethodResult(IMethodResult.MethodResultStatus.Ok)
                 Catch ex As System.Exception
                     If TypeOf ex Is SqlClient.SqlException Then
-                        If CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

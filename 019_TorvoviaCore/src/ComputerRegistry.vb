@@ -589,7 +589,7 @@ Public Class ComputerRegistry
                     Dim methResult2 As New MethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(DirectCast(Me, IDataObject), value, ignoreWarnings, EnforceDelete, methResult2.ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(soAction, ID)
+                            Broadcast(soAction, value)
                         End If
                         methResult2.Result = IMethodResult.MethodResultStatus.OK
                     Else
@@ -638,7 +638,7 @@ Public Class ComputerRegistry
                         Return New MethodResult(IMethodResult.MethodResultStatus.OK)
                     Catch ex As Exception
                         If TypeOf (ex) Is SqlException Then
-                            If DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+                            If DirectCast(ex, SqlException).Number = 547 Then
                                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                             End If
                         End If

@@ -670,7 +670,7 @@ Partial Public Class DeliveryMethod
 				Dim rVal As Boolean = mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, mr.ErrorMessage)
 				If rVal Then
 					If broadCastEvents Then
-						Broadcast(rso, ID)
+						Broadcast(rso, value)
 					End If
 					mr.Result = MethodResultStatus.MethodResult_Success
 
@@ -687,10 +687,10 @@ Partial Public Class DeliveryMethod
 				Try
 
 					rp = OpenRecord(value)
-					If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
-						Return New MethodResult(MethodResultStatus.MethodResult_Success)
-					ElseIf rp.Result <> MethodResultStatus.MethodResult_Success Then
+					If rp.Result <> MethodResultStatus.MethodResult_Success Then
 						Return rp
+					ElseIf DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+						Return New MethodResult(MethodResultStatus.MethodResult_Success)
 					End If
 
 					' ignoreWarnings is passed as True whatever the caller asked for, so only
@@ -722,9 +722,9 @@ Partial Public Class DeliveryMethod
 					Return New MethodResult(MethodResultStatus.MethodResult_Success)
 
 				Catch ex As Exception
-					' A SqlException with this ErrorCode is turned into a foreign-key message.
+					' A SqlException with this Number is turned into a foreign-key message.
 					' Any other failure is reported with its own message.
-					If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode = -2146232060 Then
+					If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					Else
 						Return New MethodResult("Error Deleting 'Delivery Method' Record: " & ex.Message, ex)

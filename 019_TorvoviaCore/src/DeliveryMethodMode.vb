@@ -517,7 +517,7 @@ Public Class DeliveryMethodMode
                 Case ISystemArguments.ClientTypeIndex.reFactorWinUI, ISystemArguments.ClientTypeIndex.Wcf
                     oResult = New MethodResult()
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, oResult.ErrorMessage) Then
-                        If broadCastEvents Then Me.Broadcast(eAction, Me.ID)
+                        If broadCastEvents Then Me.Broadcast(eAction, value)
                         oResult.Result = IMethodResult.MethodResultStatus.Success
                     Else
                         oResult.Result = IMethodResult.MethodResultStatus.ServerSideError
@@ -569,7 +569,7 @@ Public Class DeliveryMethodMode
                         ' A SqlException with this error code is reported through the foreign-key
                         ' constraint message. Every other failure falls through to the generic
                         ' error result returned below.
-                        If TypeOf ex Is SqlClient.SqlException AndAlso (CType(ex, SqlClient.SqlException)).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is SqlClient.SqlException AndAlso (CType(ex, SqlClient.SqlException)).Number = 547 Then
                             oResult = New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                             Return oResult
                         End If

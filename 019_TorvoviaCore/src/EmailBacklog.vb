@@ -791,6 +791,7 @@ Partial Public Class EmailBacklog
             For i = 0 To unCheckedValues.Length - 1
                 Dim value As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = value
 
                 If RecordExists(fArgs) Then
 
@@ -979,7 +980,7 @@ Partial Public Class EmailBacklog
                 With manMethodResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
                         If broadCastEvents Then
-                            Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, Me.ID)
+                            Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                         End If
                         .Result = IMethodResult.MethodResultStatus.Success
                     Else
@@ -1037,7 +1038,7 @@ Partial Public Class EmailBacklog
             'Check For Foreign Key 
             If TypeOf (ex) Is SqlException Then
                 Dim sqlEx As SqlException = CType(ex, SqlException)
-                If sqlEx.ErrorCode = -2146232060 Then
+                If sqlEx.Number = 547 Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

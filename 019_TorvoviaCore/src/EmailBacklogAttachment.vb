@@ -466,6 +466,7 @@ Private Const LIST_SQL_ORDER_BY As String = " ORDER BY EmailBacklogId"
                 newRecordId = CInt(unCheckedValues(i))
 
                 .ClearFilterParameters()
+                .Id = newRecordId
 
                 If Me.RecordExists(filterArgs) Then
                     Me.EnforceDelete = True
@@ -633,7 +634,7 @@ Private Const LIST_SQL_ORDER_BY As String = " ORDER BY EmailBacklogId"
             Case ISystemArguments.ClientTypeIndex.ModernWeb, ISystemArguments.ClientTypeIndex.ZalbeRexMVC
                 Dim result As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, result.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.DeleteRecord, value)
                     result.Result = IMethodResult.MethodResultStatus.OK
                 Else
                     result.Result = IMethodResult.MethodResultStatus.DoesNotExist
@@ -680,9 +681,9 @@ Private Const LIST_SQL_ORDER_BY As String = " ORDER BY EmailBacklogId"
             Return New MethodResult(IMethodResult.MethodResultStatus.OK)
         Catch ex As Exception
             If TypeOf ex Is SqlClient.SqlException Then
-                ' Only a SqlException with this ErrorCode gets the foreign-key message. Every
+                ' Only a SqlException with this Number gets the foreign-key message. Every
                 ' other exception gets the generic message below.
-                If (CType(ex, SqlClient.SqlException).ErrorCode = -2146232060) Then
+                If (CType(ex, SqlClient.SqlException).Number = 547) Then
                     Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                 End If
             End If

@@ -722,7 +722,7 @@ Partial Public Class InstallRequirement
 				' The provider result alone decides success; no local open, check or audit is
 				' done.
 				If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, aMethodResult.ErrorMessage) Then
-					If broadCastEvents Then Me.Broadcast(action, Me.ID)
+					If broadCastEvents Then Me.Broadcast(action, value)
 					aMethodResult.Result = IMethodResult.MethodResultStatus.Success
 				Else
 					aMethodResult.Result = IMethodResult.MethodResultStatus.ProviderError
@@ -770,9 +770,9 @@ Partial Public Class InstallRequirement
 
 			Dim SqlExc As System.Data.SqlClient.SqlException = TryCast(ex, System.Data.SqlClient.SqlException)
 
-			' Only a SqlException with this ErrorCode gets the foreign key wording. Every other
+			' Only a SqlException with this Number gets the foreign key wording. Every other
 			' failure reports the raw exception message.
-			If (SqlExc IsNot Nothing) AndAlso (SqlExc.ErrorCode = -2146232060) Then
+			If (SqlExc IsNot Nothing) AndAlso (SqlExc.Number = 547) Then
 				Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 			Else
 				Return New MethodResult("Error Deleting 'Install Requirement' Record: " & ex.Message, ex)

@@ -475,7 +475,7 @@ Partial Public Class LayoutRegistry
       Case ISystemArguments.ClientTypeIndex.WebClients, ISystemArguments.ClientTypeIndex.RESTfulClient
         Dim mr As IMethodResult = New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, mr.ErrorMessage) Then
-          If broadCastEvents Then Broadcast(Action, Me.ID)
+          If broadCastEvents Then Broadcast(Action, value)
           mr.Result = IMethodResult.MethodResultStatus.Success
         Else
           mr.Result = IMethodResult.MethodResultStatus.DataError
@@ -515,7 +515,7 @@ Partial Public Class LayoutRegistry
 
       Return New MethodResult(IMethodResult.MethodResultStatus.Success)
     Catch ex As Exception
-      If TypeOf (ex) Is SqlException AndAlso DirectCast(ex, SqlException).ErrorCode() = -2146232060 Then
+      If TypeOf (ex) Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then
         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
       End If
 

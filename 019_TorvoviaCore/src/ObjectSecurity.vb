@@ -732,7 +732,7 @@ Partial Public Class ObjectSecurity
             Case ISystemArguments.ClientTypeIndex.App, ISystemArguments.ClientTypeIndex.Service
                 Dim deleteResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, deleteResult.ErrorMessage) Then
-                    If broadCastEvents Then Me.Broadcast(rs, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(rs, value)
                     deleteResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     deleteResult.Result = IMethodResult.MethodResultStatus.Error
@@ -782,10 +782,10 @@ Partial Public Class ObjectSecurity
 
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is turned into the foreign key
+                    ' A SqlException with this Number is turned into the foreign key
                     ' message; every other exception gets the generic message.
                     If TypeOf (ex) Is SqlException Then
-                        If CType(ex, SqlException).ErrorCode = -2146232060 Then
+                        If CType(ex, SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         End If
                     End If

@@ -962,7 +962,7 @@ Partial Public Class OutputSubscription
 
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, dltResult.ErrorMessage) Then
 					If broadCastEvents Then
-						Broadcast(ObjectAuditEventType, ID)
+						Broadcast(ObjectAuditEventType, value)
 					End If
 					dltResult.Result = IMethodResult.MethodResultStatus.Success
 				Else
@@ -976,10 +976,10 @@ Partial Public Class OutputSubscription
 				Try
 					result = OpenRecord(value)
 
-					If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
-						Return New MethodResult(IMethodResult.MethodResultStatus.Success)
-					ElseIf result.Result <> IMethodResult.MethodResultStatus.Success Then
+					If result.Result <> IMethodResult.MethodResultStatus.Success Then
 						Return result
+					ElseIf DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+						Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 					End If
 
 					result = DeleteRecordOK(value, True)
@@ -1012,7 +1012,7 @@ Partial Public Class OutputSubscription
 
 				Catch ex As Exception
 
-					If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then ' Not specific message.
+					If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then ' Not specific message.
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
 					End If
 

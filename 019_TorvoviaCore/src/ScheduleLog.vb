@@ -1019,7 +1019,7 @@ Partial Public Class ScheduleLog
         Dim result As IMethodResult = New MethodResult
         If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, result.ErrorMessage) Then
           If broadCastEvents Then
-            Broadcast(se, Me.ID)
+            Broadcast(se, value)
           End If
           result.Result = IMethodResult.MethodResultStatus.Success
         Else
@@ -1067,7 +1067,7 @@ Partial Public Class ScheduleLog
       Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
     Catch ex As Exception
-      If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+      If TypeOf (ex) Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
         ' Foreign key error
         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
       Else

@@ -799,7 +799,7 @@ Partial Public Class ScheduleTimeUnit
                     'in an application server, this should be the point of entry, and should use transactions at other level(s) 
                     methodResult = New MethodResult
                     If Me.mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, methodResult.ErrorMessage) = True Then
-                        If broadCastEvents Then Me.Broadcast(action, ID)
+                        If broadCastEvents Then Me.Broadcast(action, value)
                         methodResult.Result = IMethodResult.MethodResultStatus.Successful
                     Else
                         methodResult.Result = IMethodResult.MethodResultStatus.Failed
@@ -845,7 +845,7 @@ Partial Public Class ScheduleTimeUnit
                         ' CoreApplication.CreateForeignKeyConstraintErrorMessage. Any other
                         ' exception gets the generic delete message. Both return a result rather
                         ' than rethrowing.
-                        If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).ErrorCode = -2146232060 Then
+                        If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                         Else
                             Return New MethodResult("Error Deleting 'Schedule Time Unit' Record: " & ex.Message, ex)

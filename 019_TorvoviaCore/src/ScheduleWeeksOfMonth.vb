@@ -509,7 +509,7 @@ Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatu
 				' Call the Delete method via API.
 				Dim MethodResult As New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, MethodResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(action, ID)
+                    If broadCastEvents Then Broadcast(action, value)
 					MethodResult.Result = MethodResultStatus.Pass
                 Else
 					MethodResult.Result = MethodResultStatus.Failure
@@ -555,7 +555,7 @@ Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatu
 				Catch exDB As System.Exception
 					' SqlExceptions with this error code get the foreign-key constraint message;
 					' every other failure gets the generic delete message.
-					If TypeOf exDB Is System.Data.SqlClient.SqlException AndAlso DirectCast(exDB, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+					If TypeOf exDB Is System.Data.SqlClient.SqlException AndAlso DirectCast(exDB, System.Data.SqlClient.SqlException).Number = 547 Then
 						Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(exDB.Message), exDB)
 					Else
 						Return New MethodResult("Error Deleting 'Schedule Weeks Of Month' Record: " & exDB.Message, exDB)

@@ -775,7 +775,7 @@ Partial Public Class Statistic
                 Dim ret = New MethodResult
                 If Me.mSysArgs.DalvaVanProvider.DeleteRecord(CType(Me, IDataObject), value, ignoreWarnings, Me.EnforceDelete, ret.ErrorMessage) Then
                     'Broadcast that this record has been deleted
-                    If broadCastEvents Then Me.Broadcast(zalbeRexAction, Me.ID)
+                    If broadCastEvents Then Me.Broadcast(zalbeRexAction, value)
                     ret.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     ret.Result = IMethodResult.MethodResultStatus.FailedDataProvider
@@ -807,7 +807,7 @@ Partial Public Class Statistic
                     If broadCastEvents Then Me.Broadcast(zalbeRexAction, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Statistic' Record: " & ex.Message, ex)

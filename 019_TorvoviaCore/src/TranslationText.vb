@@ -440,6 +440,7 @@ Partial Public Class TranslationText
             For i = 0 To unCheckedValues.Length - 1
                 Dim uncheckedId As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = uncheckedId
                 If Me.RecordExists(filterArgs) Then
 
                     EnforceDelete = True
@@ -596,7 +597,7 @@ Partial Public Class TranslationText
             Case Interfaces.ISystemArguments.ClientTypeIndex.RDP, Interfaces.ISystemArguments.ClientTypeIndex.RDPWithClientDatasets
                 Dim rdpResult As MethodResult = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, rdpResult.ErrorMessage) Then
-                    If broadCastEvents Then Broadcast(Interfaces.IObjectEvents.zalbeRexAction.ObjectDeleted, ID)
+                    If broadCastEvents Then Broadcast(Interfaces.IObjectEvents.zalbeRexAction.ObjectDeleted, value)
                     rdpResult.Result = Interfaces.IMethodResult.MethodResultStatus.Success
                 Else
                     rdpResult.Result = Interfaces.IMethodResult.MethodResultStatus.SaveFailedUpdateError
@@ -637,7 +638,7 @@ Partial Public Class TranslationText
             If broadCastEvents Then Me.Broadcast(IObjectEvents.zalbeRexAction.ObjectDeleted, value)
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
-            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).ErrorCode = -2146232060 Then
+            If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             Else
                 Return New MethodResult("Error Deleting 'Translation Text' Record: " & ex.Message, ex)

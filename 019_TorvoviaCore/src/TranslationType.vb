@@ -724,7 +724,7 @@ Partial Public Class TranslationType
                 Dim serviceMethodResult As New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, serviceMethodResult.ErrorMessage) Then
                     If broadCastEvents Then
-                        Broadcast(IObjectEvents.zalbeRexAction.defDeleteAction, ID)
+                        Broadcast(IObjectEvents.zalbeRexAction.defDeleteAction, value)
                     End If
                     serviceMethodResult.Result = IMethodResult.MethodResultStatus.OK
                 Else
@@ -774,10 +774,10 @@ Partial Public Class TranslationType
                     Return New MethodResult(IMethodResult.MethodResultStatus.OK)
 
                 Catch ex As Exception
-                    ' A SqlException with this ErrorCode is reported through
+                    ' A SqlException with this Number is reported through
                     ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the
                     ' generic message.
-                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).ErrorCode = -2146232060 Then
+                    If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
                     End If
                     Return New MethodResult("Error Deleting 'Translation Type' Record: " & ex.Message, ex)

@@ -9,18 +9,15 @@ Public Class MyobSupplierHandler
 
     ''' <summary>
     ''' Returns Nothing on any failure, not only when the supplier is missing, and puts the reason
-    ''' in errMsg. Callers treat Nothing as "does not exist".
+    ''' in errMsg.
     ''' </summary>
     Public Function GetSpecific(service As MyobAdvancedRestService, classID As String, ByRef errMsg As String) As MyobAdvancedJson_Supplier Implements IBaseApiHandler(Of MyobAdvancedJson_Supplier).GetSpecific
         Try
-            Dim url = service.GetUri(MyobAdvancedRestService.ApiOperations.Suppliers)
-            ' The ID is appended as-is as the final path segment.
-            url += "/" + classID
-
-            Dim result = service.AuthenticatedGet(url)
+            Dim existing As MyobAdvancedJson_Supplier = Nothing
+            Dim result = Me.LookupSupplier(service, classID, existing, errMsg)
 
             If (result.IsSuccessStatusCode) Then
-                Return JsonSerialisationHelper.GetJsonObject(Of MyobAdvancedJson_Supplier)(result)
+                Return existing
 
             Else
                 Throw New Exception("Error getting Supplier: " + service.GetResponseErrorMessage(result))
@@ -88,7 +85,7 @@ Public Class MyobSupplierHandler
 
         Dim businessHandler As New MyobBusinessAccountHandler
         Dim busAcctJson As New MyobAdvancedJson_BusinessAccount
-        ' The business account shares the supplier's ID. That is what lets the GetSpecific lookup
+        ' The business account shares the supplier's ID. That is what lets the LookupSupplier call
         ' below find the supplier after conversion.
         busAcctJson.BusinessAccountID = json.VendorID
         busAcctJson.Name = json.VendorName
@@ -153,6 +150,7 @@ Public Class MyobSupplierHandler
     Private Function LookupSupplier(service As MyobAdvancedRestService, classID As String, ByRef existing As MyobAdvancedJson_Supplier, ByRef errMsg As String) As HttpResponseMessage
         existing = Nothing
         Dim url = service.GetUri(MyobAdvancedRestService.ApiOperations.Suppliers)
+        ' The ID is appended as-is as the final path segment.
         url += "/" + classID
         Dim result = service.AuthenticatedGet(url)
         If (result.IsSuccessStatusCode) Then

@@ -500,11 +500,7 @@ Public Class BrandToCustomerGroup
                 End If
                 If RecordExists(filterArgs) = False Then
                     AddNew()
-                    If parentIsBrand Then
-                        BrandId = iParentId : CustomerGroupId = currValue
-                    Else
-                        CustomerGroupId = iParentId : BrandId = currValue
-                    End If
+                    BrandId = .BrandId : CustomerGroupId = .CustomerGroupId
                     Dim res As IMethodResult = SaveRecord(False)
                     If res.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return res

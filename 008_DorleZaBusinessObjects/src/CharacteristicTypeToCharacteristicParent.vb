@@ -459,8 +459,8 @@ Imports System.ComponentModel.DataAnnotations
                             ' AddNew replaces the current row, so any record loaded in this
                             ' instance is discarded by this loop.
                             Me.AddNew()
-                            Me.CharacteristicTypeId = If(parentIsCharacteristicParent, itemId, filterId)
-                            Me.CharacteristicParentId = If(parentIsCharacteristicParent, filterId, itemId)
+                            Me.CharacteristicTypeId = .CharacteristicTypeId()
+                            Me.CharacteristicParentId = .CharacteristicParentId()
                             Dim returnValue As IMethodResult = SaveRecord(False)
                             ' Processing stops at the first failure. Links already saved or
                             ' deleted by earlier iterations are not undone by this method.

@@ -556,8 +556,8 @@ Public Class ChargeMethodToCharacteristicParent
                         'WORM Table - check if same record exists
                         If Me.RecordExists(filterargs) = False Then
                             Me.AddNew()
-                            Me.ChargeMethodId = If(parentIsCharacteristicParent, checkedValue, theParentId)
-                            Me.CharacteristicParentId = If(parentIsCharacteristicParent, theParentId, checkedValue)
+                            Me.ChargeMethodId = .ChargeMethodId
+                            Me.CharacteristicParentId = .CharacteristicParentId
                             findResult = Me.SaveRecord(False)
                             ' Inserts run before deletes. The first failing save or delete ends
                             ' the pass and returns its result, and changes already made stay in

@@ -846,7 +846,7 @@ End Function
               End If
 
               ' Are we ignoring the date or enforcing it
-               If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) AndAlso _
+               If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And _
                   Me.EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.OK)
 
 

@@ -164,11 +164,20 @@ Public Class OutputSubscriptionEdit
     Private Sub OutputSubscriptionEdit_Load(sender As Object, e As System.EventArgs) Handles Me.Load
         Try
             ' Any failure to load the icon is ignored, and the default icon stays.
-            Me.Icon = System.Drawing.Icon.FromHandle(CType(ObjectImageManager.LoadObjectImage(GetType(OutputSubscription).Name), System.Drawing.Bitmap).GetHicon())
+            Using bmp As System.Drawing.Bitmap = CType(ObjectImageManager.LoadObjectImage(GetType(OutputSubscription).Name), System.Drawing.Bitmap)
+                Dim hIcon As IntPtr = bmp.GetHicon()
+                Try
+                    Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+                Finally
+                    DestroyIcon(hIcon)
+                End Try
+            End Using
         Catch
         End Try
     End Sub
 #End Region
+
+    Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
 
 #Region " OutputSubscriptionEdit_Shown "
     Private Sub OutputSubscriptionEdit_Shown(sender As Object, e As System.EventArgs) Handles Me.Shown
@@ -870,6 +879,7 @@ Public Class OutputSubscriptionEdit
                 Me.BaseEditRecordState = BaseEditForm.BaseEditRecordStateIndex.ExistingRecord
             Else
                 Me.BaseEditRecordState = BaseEditForm.BaseEditRecordStateIndex.NoRecord
+                Me.IsLoading = False
                 mSysArgs.ShowErr(Me, methodResult)
                 Return False
             End If
@@ -1009,7 +1019,7 @@ Public Class OutputSubscriptionEdit
                 Dim nonDirtyControlName As String = String.Empty
             End If
 
-            With Me.ScheduleLogListControl1
+            With Me.ScheduleProcessListControl1
                 ' Grid changes are saved only after the parent Id is known.
                 ' PopulateParentKeyColumnData gives unsaved rows that key first.
                 If .GridEditable And .HasChanges Then

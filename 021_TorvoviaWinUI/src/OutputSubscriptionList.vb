@@ -1,4 +1,5 @@
 Imports System.ComponentModel
+Imports System.Runtime.InteropServices
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
 Imports Torvovia.WinUI.Application
@@ -8,6 +9,10 @@ Public Class OutputSubscriptionList
     Inherits BaseListForm
 
     Private mSelectMessageID As Long
+
+    <DllImport("user32.dll")>
+    Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+    End Function
 
     Public Sub New()
         Me.New(BaseBusinessClass.SysArgsCommon)
@@ -90,7 +95,16 @@ Public Class OutputSubscriptionList
         Try
             ' Any failure loading the icon is ignored so the form still opens with its default
             ' icon.
-            Me.Icon = System.Drawing.Icon.FromHandle(CType(ObjectImageManager.LoadObjectImage(GetType(OutputSubscription).Name), System.Drawing.Bitmap).GetHicon)
+            Dim bmp As System.Drawing.Bitmap = CType(ObjectImageManager.LoadObjectImage(GetType(OutputSubscription).Name), System.Drawing.Bitmap)
+            Dim hIcon As IntPtr = bmp.GetHicon
+            Try
+                Using tmpIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
+                    Me.Icon = CType(tmpIcon.Clone(), System.Drawing.Icon)
+                End Using
+            Finally
+                DestroyIcon(hIcon)
+                bmp.Dispose()
+            End Try
         Catch
         End Try
     End Sub

@@ -505,7 +505,7 @@ Public Class OutputSubscriptionListControl
             End If
 
             ' now set any default that you require, custom BO properties for example
-            If ReportCriteriaControlID <> Nothing Then mDataRow("SubscriptionId") = SubscriptionId
+            If SubscriptionId <> 0 Then mDataRow("SubscriptionId") = SubscriptionId
             If DeliveryMethodId <> Nothing Then mDataRow("DeliveryMethodId") = DeliveryMethodId
             If DeliveryFormatId <> Nothing Then mDataRow("DeliveryFormatId") = DeliveryFormatId
             If DeliveryStatusId <> Nothing Then mDataRow("DeliveryStatusId") = DeliveryStatusId
@@ -618,6 +618,7 @@ Public Class OutputSubscriptionListControl
 
                     mMethod = BusinessObject.OpenDataRow(mDataRow)
                     If mMethod.Result <> IMethodResult.MethodResultStatus.Success Then
+                        objObjectEvents.CacheDrop()
                         mSysArgs.ShowErr(Me, mMethod)
                         Return False
                     End If
@@ -699,7 +700,7 @@ Public Class OutputSubscriptionListControl
                         mHideColumnNameList.Add(.Columns(0).FieldName)
 
                         mHideColumnNameList.Add("ReportCriteriaControlID")
-                        If ReportCriteriaControlID = Nothing Then
+                        If ReportCriteriaControlID <> Nothing Then
                             mHideColumnNameList.Add("Report Criteria Control")
                         End If
                         mHideColumnNameList.Add("DeliveryMethodId")

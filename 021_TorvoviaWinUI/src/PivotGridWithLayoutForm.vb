@@ -277,6 +277,11 @@ Public Class PivotGridWithLayoutForm
             ' above.
             If (pcl IsNot Nothing) Then
                 RemoveHandler pcl.CreateReportHeaderArea, AddressOf pcl_CreateReportHeaderArea
+                If Not showPreview Then
+                    Dim ps As PrintingSystem = pcl.PrintingSystem
+                    pcl.Dispose()
+                    If ps IsNot Nothing Then ps.Dispose()
+                End If
             End If
         End Try
     End Sub
@@ -362,7 +367,7 @@ Public Class PivotGridWithLayoutForm
                 mActiveControl = mPivotChartControl
             Case PivotReportingTemplate.DisplayTypeIndex.ChartOnly
                 mPivotChartControl.Visible = True
-                mPivotChartControl.DisplayMode = PivotWithChartDisplayMode.GridOnly
+                mPivotChartControl.DisplayMode = PivotWithChartDisplayMode.ChartOnly
                 mPivotChartControl.BringToFront()
                 mActiveControl = mPivotChartControl
             Case PivotReportingTemplate.DisplayTypeIndex.GridOnly
@@ -680,10 +685,14 @@ Public Class PivotGridWithLayoutForm
             ' key and layout XML. This form stays dirty. When a LayoutRegistry added event with an
             ' Integer ID arrives, ObjectChanged selects and loads that layout.
             editForm.OpenForm(0, defaults)
+            mLayoutSaveAsOpened = True
         Catch ex As Exception
             mSysArgs.ShowErr(Me, ex)
         End Try
     End Sub
+
+    ' Set once SavelayoutAs has opened its edit form, which then holds the layout to save.
+    Private mLayoutSaveAsOpened As Boolean
 
     Public Sub SaveLayout()
         ' With no saved layout selected there is nothing to overwrite, so this becomes a Save As.
@@ -788,11 +797,14 @@ Public Class PivotGridWithLayoutForm
     Private Sub PivotGridWithLayoutForm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         Try
             If Me.IsDirty Then
-                ' Yes saves and closing goes on. Cancel, or an error thrown while asking or
-                ' saving, keeps the form open.
+                ' Yes saves, and closing goes on only when the changes were saved or a Save As
+                ' form now holds them. Cancel, or an error thrown while asking or saving, keeps
+                ' the form open.
                 Select Case MessageBoxShow("Do you want to save your layout changes?", Me.Text, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
                     Case DialogResult.Yes
+                        mLayoutSaveAsOpened = False
                         SaveLayout()
+                        e.Cancel = Me.IsDirty AndAlso Not mLayoutSaveAsOpened
                     Case DialogResult.No
                     Case DialogResult.Cancel
                         e.Cancel = True

@@ -421,9 +421,9 @@ Public Class PivotReportingTemplateEdit
             With mMasterTemplate
                 ' Keeps the cached object only when its Id already matches the selected master id.
                 ' A zero id resets it to a new record, and any other id reopens it from storage.
-                If Not (.Id = 0 And Not IsDBNull(MasterTemplateId.Value)) AndAlso (.Id = MasterTemplateId.Value) Then
+                If MasterTemplateId.HasValue AndAlso .Id = MasterTemplateId.Value Then
                     'Do nothing
-                ElseIf MasterTemplateId = 0 Then
+                ElseIf Not MasterTemplateId.HasValue Then
                     .AddNew()
                 Else
                     Dim result As IMethodResult = .OpenRecord(MasterTemplateId)
@@ -546,6 +546,7 @@ Public Class PivotReportingTemplateEdit
         Me.DefaultValues = defaultValues
         If Not OpenRecord(id) Then
             Me.Close()
+            Application.Forms.Remove(Me)
             Me.Dispose()
             Exit Sub
         End If
@@ -682,13 +683,14 @@ Public Class PivotReportingTemplateEdit
                 Select Case result.Result
                     Case IMethodResult.MethodResultStatus.RecordChanged
                         ' On OK, a fresh form is opened on the same Id so the user can see the
-                        ' stored version. Execution then continues to the post-save steps below.
+                        ' stored version. The save is still reported as not done.
                         Dim Dr As DialogResult = MessageBoxShow(result.ErrorMessage & vbNewLine & "Re-open this record now?", Me.Text, MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
                         If Dr = Windows.Forms.DialogResult.OK Then
                             Dim objForm As New PivotReportingTemplateEdit(mSysArgs)
                             objForm.OpenForm(Id)
                             objForm.Text = "Re-opened: " & objForm.Text
                             objForm = Nothing
+                            Return False
                         Else
                             Return False
                         End If

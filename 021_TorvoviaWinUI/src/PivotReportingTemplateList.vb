@@ -15,6 +15,7 @@ Public Class PivotReportingTemplateList
 
     Private mSelectMessageID As Long
     Dim _ApplicationIndex As Constants.ApplicationIndex
+    Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
     'EVENT PROCEDURES
 
     Public Sub New()
@@ -205,10 +206,18 @@ Public Class PivotReportingTemplateList
     Private Sub PivotReportingTemplateList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ' Set form icon
-            Me.Icon = System.Drawing.Icon.FromHandle(CType(ObjectImageManager.LoadObjectImage(GetType(PivotReportingTemplate).Name), System.Drawing.Bitmap).GetHicon)
+            Dim hIcon As IntPtr
+            Using bmp As System.Drawing.Bitmap = CType(ObjectImageManager.LoadObjectImage(GetType(PivotReportingTemplate).Name), System.Drawing.Bitmap)
+                hIcon = bmp.GetHicon
+            End Using
+            Using tmpIcon = System.Drawing.Icon.FromHandle(hIcon)
+                Me.Icon = CType(tmpIcon.Clone(), System.Drawing.Icon)
+            End Using
             If PivotReport.FormIcon IsNot Nothing Then
                 Me.Icon = PivotReport.FormIcon
             End If
+            ' Last, so a failing DestroyIcon (no user32 on Mono) skips nothing above.
+            DestroyIcon(hIcon)
         Catch
         End Try
     End Sub
@@ -323,6 +332,10 @@ Public Class PivotReportingTemplateList
             Catch ex As Exception
                 mSysArgs.ShowErr(Me, ex)
             End Try
+            If templateIds.Count = 0 Then
+                Me.MessageBoxShowInfo("No templates selected", "Export Templates")
+                Exit Sub
+            End If
         End If
 
         Dim templateExportResult = PivotReport.ExportTemplates(mSysArgs, templateIds)

@@ -468,6 +468,7 @@ Partial Public Class PivotReportingTemplateListControl
 
               method = BusinessObject.OpenDataRow(row)
               If method.Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then
+                objObjectEvents.CacheDrop()
                 mSysArgs.ShowErr(Me, method)
                 Return False
               End If

@@ -1,4 +1,5 @@
 Imports System.ComponentModel
+Imports System.Runtime.InteropServices
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
 Imports Torvovia.Interfaces.IObjectEvents.zalbeRexAction
@@ -64,11 +65,24 @@ Partial Public Class PurgeTableEdit
         Handles Me.Load
         Try
             ' A missing or unreadable image leaves the default icon.
-            Me.Icon = Icon.FromHandle(CType(ObjectImageManager.LoadObjectImage(GetType(Core.PurgeTable).Name), Bitmap).GetHicon)
+            Using bmp As Bitmap = CType(ObjectImageManager.LoadObjectImage(GetType(Core.PurgeTable).Name), Bitmap)
+                Dim hIcon As IntPtr = bmp.GetHicon
+                Try
+                    Using tmpIcon As Icon = Icon.FromHandle(hIcon)
+                        Me.Icon = CType(tmpIcon.Clone, Icon)
+                    End Using
+                Finally
+                    DestroyIcon(hIcon)
+                End Try
+            End Using
         Catch ex As Exception
 
         End Try
     End Sub
+
+    <DllImport("user32.dll")>
+    Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+    End Function
 
     Private Sub PurgeTableEdit_Shown(sender As Object, e As EventArgs) _
         Handles Me.Shown
@@ -471,6 +485,7 @@ Partial Public Class PurgeTableEdit
                             Dim Frm As New PurgeTableEdit(mSysArgs)
                             Frm.OpenForm(Id)
                             Frm.Text = "Re-opened: " & Frm.Text
+                            Return False
                         Else
                             Return False
                         End If

@@ -117,6 +117,10 @@ Public Class PurgeTableList
 
 #Region "Form Loading and Closing"
 
+    <System.Runtime.InteropServices.DllImport("user32.dll")>
+    Private Shared Function DestroyIcon(ByVal handle As IntPtr) As Boolean
+    End Function
+
     ''' <summary>
     ''' Sets the PurgeTableList form icon.
     ''' </summary>
@@ -126,7 +130,14 @@ Public Class PurgeTableList
     Private Sub PurgeTableList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ' Any failure to build the icon is ignored and the form keeps its default icon.
-            Me.Icon = System.Drawing.Icon.FromHandle(CType(ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.PurgeTable).Name), System.Drawing.Bitmap).GetHicon)
+            Dim IconHandle As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.PurgeTable).Name), System.Drawing.Bitmap).GetHicon
+            Try
+                Using TempIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(IconHandle)
+                    Me.Icon = CType(TempIcon.Clone(), System.Drawing.Icon)
+                End Using
+            Finally
+                DestroyIcon(IconHandle)
+            End Try
         Catch
         End Try
 

@@ -54,9 +54,8 @@ Public Class BaseReportCriteriaControlV2
         If Not _RenreLorSchedule Is Nothing And Not _CurrentScheduleProcess Is Nothing Then
             _RenreLorSchedule.ScheduleFactory.AddLogItem(_CurrentScheduleProcess, Message & vbCrLf & ex.ToString, Constants.ScheduleLogImportanceIndex.Exception)
         Else
-            ' In the interactive path only the exception is shown, and Message reaches only the
-            ' schedule log.
-            mSysArgs.ShowErr(sender, ex)
+            ' In the interactive path Message is shown (translated) above the exception text.
+            mSysArgs.ShowErr(sender, Message, ex)
         End If
     End Sub
 
@@ -227,9 +226,8 @@ Public Class BaseReportCriteriaControlV2
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Overridable Function LoadCriteria(ByVal criteria As IReportCriteriaControl, ByVal args As ReportCriteriaControlFilterArgument) As IMethodResult
-        ' The record is attached before the arguments are applied. On failure only this control's
-        ' LoadedReportCriteria is cleared, which is the same object as the argument's only when
-        ' criteria is Me.
+        ' The record is attached before the arguments are applied. On failure the record is
+        ' cleared from criteria again.
         criteria.LoadedReportCriteria = args
 
         Try
@@ -240,7 +238,7 @@ Public Class BaseReportCriteriaControlV2
                 rc.PivotGridLayoutXML = args.PivotGridLayoutXml
             End If
         Catch ex As Exception
-            LoadedReportCriteria = Nothing
+            criteria.LoadedReportCriteria = Nothing
             Return New MethodResult("Error Loading Saved Criteria into Report Args: " & ex.Message, ex)
         End Try
 
@@ -249,11 +247,11 @@ Public Class BaseReportCriteriaControlV2
 
     Public Overridable Function SaveCriteria(ByVal criteria As IReportCriteriaControl, name As String, description As String) As IMethodResult
         Dim result As IMethodResult = Nothing
-        ' Saving an unloaded criteria relies on criteria being this control. The new record goes
-        ' to Me.LoadedReportCriteria, while the With block reads criteria.LoadedReportCriteria.
+        ' Saving an unloaded criteria attaches a new record to criteria, which the With block
+        ' then reads.
         If Not criteria.IsLoadedFromCriteria Then
-            LoadedReportCriteria = New ReportCriteriaControlFilterArgument(mSysArgs)
-            LoadedReportCriteria.AddNew()
+            criteria.LoadedReportCriteria = New ReportCriteriaControlFilterArgument(mSysArgs)
+            criteria.LoadedReportCriteria.AddNew()
         End If
 
         Try
@@ -361,9 +359,9 @@ Public Class BaseReportCriteriaControlV2
                 delivery.DeliveryMethodId = dliveryType
                 delivery.Process = process
                 ' When an e-mail column is named, each subscriber gets the address from their row.
-                ' CStr throws if that cell is DBNull.
+                ' A DBNull cell gives an empty address.
                 If outputSubscritpion.SubscriberColumnEmailAddress.Length > 0 Then
-                    delivery.EmailAddress = CStr(row(outputSubscritpion.SubscriberColumnEmailAddress))
+                    delivery.EmailAddress = Convert.ToString(row(outputSubscritpion.SubscriberColumnEmailAddress))
                 Else
                     delivery.EmailAddress = outputSubscritpion.EmailAddress
                 End If

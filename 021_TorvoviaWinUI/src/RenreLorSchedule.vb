@@ -150,7 +150,7 @@ Public Class RenreLorSchedule
             BodyBuilder.Append("<BR>")
 
             'Create the report attachment which we will include along with the message.
-            Dim MailAttachment As New Net.Mail.Attachment(fileName)
+            Dim MailAttachment As Net.Mail.Attachment
 
             With mail
                 .To.Add(deliveryArgs.EmailAddress)
@@ -166,6 +166,7 @@ Public Class RenreLorSchedule
                 If fileName.Length > 0 Then
                     'Sometimes take a while to write prior to emailing
                     System.Threading.Thread.Sleep(6000)
+                    MailAttachment = New Net.Mail.Attachment(fileName)
                     .Attachments.Add(MailAttachment)
                 End If
                 .Body = BodyBuilder.ToString
@@ -246,10 +247,11 @@ Public Class RenreLorSchedule
                         ' The whole export is read into memory and written to the request
                         ' stream in one call.
                         Dim fileBuffer() As Byte = File.ReadAllBytes(tempFileName)
-                        Dim newStream As Stream = SourceRequest.GetRequestStream()
-                        newStream.Write(fileBuffer, 0, fileBuffer.Length)
-                        newStream.Close()
-                        newStream.Dispose()
+                        Using newStream As Stream = SourceRequest.GetRequestStream()
+                            newStream.Write(fileBuffer, 0, fileBuffer.Length)
+                            newStream.Close()
+                            newStream.Dispose()
+                        End Using
 
                         Return True
                     Catch ex As Exception

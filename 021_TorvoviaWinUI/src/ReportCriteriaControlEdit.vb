@@ -37,6 +37,8 @@ Partial Public Class ReportCriteriaControlEdit
         'Add any initialization after the InitializeComponent() call.
         If businessObject Is Nothing Then Throw New ArgumentNullException("businessObject", "businessObject is null.")
 
+        DataObject = businessObject
+
         ' The form uses the same system arguments as the record it edits.
         Me.NewCommon(DirectCast(businessObject, BaseBusinessClass).SysArgs, listSource)
 
@@ -67,7 +69,16 @@ Partial Public Class ReportCriteriaControlEdit
         Try
             ' A missing or unreadable image leaves the default icon. Failures are ignored so the
             ' form still loads.
-            Me.Icon = System.Drawing.Icon.FromHandle(DirectCast(ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.ReportCriteriaControl).Name), System.Drawing.Bitmap).GetHicon())
+            Using bmp As System.Drawing.Bitmap = DirectCast(ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.ReportCriteriaControl).Name), System.Drawing.Bitmap)
+                Dim hIcon As IntPtr = bmp.GetHicon()
+                Try
+                    Using tmpIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
+                        Me.Icon = DirectCast(tmpIcon.Clone(), System.Drawing.Icon)
+                    End Using
+                Finally
+                    DestroyIcon(hIcon)
+                End Try
+            End Using
         Catch
         End Try
     End Sub
@@ -694,6 +705,7 @@ Partial Public Class ReportCriteriaControlEdit
             cancel = Me.SaveRecord() = False
 
         Catch ex As Exception
+            cancel = True
             mSysArgs.ShowErr(System.Reflection.MethodBase.GetCurrentMethod().Name, ex)
         End Try
 
@@ -727,6 +739,8 @@ Partial Public Class ReportCriteriaControlEdit
 #Region " Private variables"
 
     Private mListSource As IFormListHelper      ' Optional List-Helper for FK fields.
+
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
 
     ' True if first focus for this form set yet, else false.
     Private mbFirstFocusSet As Boolean

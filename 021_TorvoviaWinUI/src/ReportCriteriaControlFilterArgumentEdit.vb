@@ -48,6 +48,7 @@ Public Class ReportCriteriaControlFilterArgumentEdit
             ' A null business object is rejected before its SysArgs are read.
             Throw New ArgumentNullException("businessObject", "businessObject is null.")
         Else
+            DataObject = businessObject
             NewCommon(businessObject.SysArgs, listSource)
         End If
     End Sub

@@ -16,6 +16,8 @@ Public Class ReportCriteriaControlFilterArgumentList
     ''' </summary>
     Private mSelectMessageID As Long
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     ''' ----------------------------------------------------------------------------
     ''' <overloads>Overloads Public Sub New()</overloads>
     ''' <summary>
@@ -122,9 +124,17 @@ Public Class ReportCriteriaControlFilterArgumentList
 
     Private Sub ReportCriteriaControlFilterArgumentList_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Try
-            Dim bitmap As Bitmap = ObjectImageManager.LoadObjectImage(GetType(ReportCriteriaControlFilterArgument).Name)
-            ' Any failure to load the image leaves the form's existing icon in place.
-            Me.Icon = Drawing.Icon.FromHandle(bitmap.GetHicon)
+            Using bitmap As Bitmap = ObjectImageManager.LoadObjectImage(GetType(ReportCriteriaControlFilterArgument).Name)
+                ' Any failure to load the image leaves the form's existing icon in place.
+                Dim hIcon As IntPtr = bitmap.GetHicon
+                Try
+                    Using tempIcon As Drawing.Icon = Drawing.Icon.FromHandle(hIcon)
+                        Me.Icon = DirectCast(tempIcon.Clone(), Drawing.Icon)
+                    End Using
+                Finally
+                    DestroyIcon(hIcon)
+                End Try
+            End Using
         Catch
         End Try
     End Sub

@@ -456,6 +456,7 @@ Public Class ReportCriteriaControlFilterArgumentListControl
                         Case DataRowState.Added, DataRowState.Modified
                             mr = BusinessObject.OpenDataRow(dr)
                             If mr.Result <> IMethodResult.MethodResultStatus.Success Then
+                                Me.objObjectEvents.CacheDrop()
                                 Me.mSysArgs.ShowErr(Me, mr)
                                 Return False
                             End If
@@ -514,7 +515,7 @@ Public Class ReportCriteriaControlFilterArgumentListControl
                         visibleControls.Add(.Columns(0).FieldName)
 
                         visibleControls.Add("ReportCriteriaControlID")
-                        If Me.ReportCriteriaControlID = Guid.Empty Then
+                        If Not Me.ReportCriteriaControlID = Interfaces.Constants.EmptyGuidValue AndAlso Not Me.ReportCriteriaControlID = Guid.Empty Then
                             visibleControls.Add("Report")
                         End If
 

@@ -108,22 +108,37 @@ Public Class ReportCriteriaControlList
         ' -----------------------------------------------------------------
         If mSelectMessageID <> 0 Then
             ' Only SelectedKeyValue goes back to the caller, whatever AllowMultiSelect allows.
-            mSysArgs.ObjectEvents.SendMessage(mSelectMessageID, ReportCriteriaControlListControl1.SelectedKeyValue)
-            ' Clearing the ID stops a second OK from sending the same reply again.
-            mSelectMessageID = 0
+            Dim sysArgs As ISystemArguments = mSysArgs
+            Dim keyValue As Object = ReportCriteriaControlListControl1.SelectedKeyValue
+            ' The reply is sent only once the close has gone through, since the unsaved-changes
+            ' prompt in FormClosing can still cancel it.
+            Me.Close()
+            If Not Me.Visible Then
+                sysArgs.ObjectEvents.SendMessage(mSelectMessageID, keyValue)
+                ' Clearing the ID stops a second OK from sending the same reply again.
+                mSelectMessageID = 0
+            End If
+        Else
+            Me.Close()
         End If
-
-        ' The reply is already sent before FormClosing asks about unsaved changes, and that prompt
-        ' can still cancel the close.
-        Me.Close()
     End Sub
+
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
 
     Private Sub ReportCriteriaControlList_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Try
-            Dim bitmap As Bitmap = ObjectImageManager.LoadObjectImage(GetType(ReportCriteriaControl).Name)
-            ' If the image cannot be loaded or converted, the error is ignored and the current
-            ' icon stays.
-            Me.Icon = Drawing.Icon.FromHandle(bitmap.GetHicon)
+            Using bitmap As Bitmap = ObjectImageManager.LoadObjectImage(GetType(ReportCriteriaControl).Name)
+                ' If the image cannot be loaded or converted, the error is ignored and the current
+                ' icon stays.
+                Dim hIcon As IntPtr = bitmap.GetHicon
+                Try
+                    Using tempIcon As Drawing.Icon = Drawing.Icon.FromHandle(hIcon)
+                        Me.Icon = CType(tempIcon.Clone(), Drawing.Icon)
+                    End Using
+                Finally
+                    DestroyIcon(hIcon)
+                End Try
+            End Using
         Catch
         End Try
     End Sub

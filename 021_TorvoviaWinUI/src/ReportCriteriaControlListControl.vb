@@ -411,6 +411,7 @@ Public Class ReportCriteriaControlListControl
                                 methodResult = Me.BusinessObject.OpenDataRow(curRow)
                                 If methodResult.Result <> IMethodResult.MethodResultStatus.Success Then
 
+                                    objObjectEvents.CacheDrop()
                                     Me.mSysArgs.ShowErr(Me, methodResult)
 
                                     Return False
@@ -501,7 +502,7 @@ Public Class ReportCriteriaControlListControl
                         For Each col In gView.Columns
                             If col.Visible Then
                                 key = col.FieldName
-                                col.OptionsColumn.AllowEdit = False
+                                col.OptionsColumn.AllowEdit = True
                             End If
                         Next
                     End If

@@ -625,7 +625,7 @@ Partial Class ReportDesigner
         SuperToolTip61.MaxWidth = 210
         Me.PrintPreviewBarItem29.SuperTip = SuperToolTip61
         Me.PrintPreviewBarItem30.Caption = "PDF File"
-        Me.PrintPreviewBarItem30.Command = DevExpress.XtraPrinting.PrintingSystemCommand.ExportPdf
+        Me.PrintPreviewBarItem30.Command = DevExpress.XtraPrinting.PrintingSystemCommand.SendPdf
         Me.PrintPreviewBarItem30.ContextSpecifier = Me.XrDesignRibbonController1
         Me.PrintPreviewBarItem30.Description = "Adobe Portable Document Format"
         Me.PrintPreviewBarItem30.Enabled = False
@@ -642,7 +642,7 @@ Partial Class ReportDesigner
         SuperToolTip62.MaxWidth = 210
         Me.PrintPreviewBarItem30.SuperTip = SuperToolTip62
         Me.PrintPreviewBarItem31.Caption = "Text File"
-        Me.PrintPreviewBarItem31.Command = DevExpress.XtraPrinting.PrintingSystemCommand.ExportTxt
+        Me.PrintPreviewBarItem31.Command = DevExpress.XtraPrinting.PrintingSystemCommand.SendTxt
         Me.PrintPreviewBarItem31.ContextSpecifier = Me.XrDesignRibbonController1
         Me.PrintPreviewBarItem31.Description = "Plain Text"
         Me.PrintPreviewBarItem31.Enabled = False

@@ -357,7 +357,7 @@ Public Class ReportForm
                 Exit Sub
             End Try
 
-            Dim tool As New DevExpress.XtraReports.UI.ReportPrintTool(rpt, False)
+            Using tool As New DevExpress.XtraReports.UI.ReportPrintTool(rpt, False)
 
             Try
                 ' An empty printer name sends the report to the default printer.
@@ -377,6 +377,7 @@ Public Class ReportForm
                     mSysArgs.ShowErr(Me, exDialog)
                 End Try
             End Try
+            End Using
         End If
         Me.Cursor = Cursors.Default
 
@@ -901,8 +902,11 @@ Public Class ReportForm
     Public Sub SetFilterAreaCollapsedHeight(ByVal height As Integer, ByVal applyNow As Boolean)
         ' Without applyNow, this still changes which height IsFilterAreaCollapsed treats as
         ' collapsed.
+        Dim wasCollapsed As Boolean = Me.IsFilterAreaCollapsed
         Me.FilterAreaCaptionHeight = height
-        If applyNow Then
+        If applyNow AndAlso wasCollapsed Then
+            GrpSavedCriteria.Height = height
+        ElseIf applyNow Then
             CollapseFilterArea()
         End If
     End Sub

@@ -103,7 +103,7 @@ Public Class ReportRangeControl
 
         ' DBNull.Value, as set by Clear, converts to an empty string, so an unset bound adds no
         ' condition.
-        If RangeFrom.ToString <> "" Then
+        If Convert.ToString(RangeFrom) <> "" Then
             comparisonStr = ">="
             filter = New Torvovia.Core.FilterParameter(tableName, fieldName, dataType, RangeFrom, comparisonStr, FromParameterName(parameterName))
             ' Example: description "Code" and picked text "A10" give "Code>=A10".
@@ -111,7 +111,7 @@ Public Class ReportRangeControl
             filterArgs.FilterParameters.Add(filter)
         End If
 
-        If RangeTo.ToString <> "" Then
+        If Convert.ToString(RangeTo) <> "" Then
             comparisonStr = "<="
             filter = New Torvovia.Core.FilterParameter(tableName, fieldName, dataType, RangeTo, comparisonStr, ToParameterName(parameterName))
             filter.Description = description & comparisonStr & CmbTo.Text

@@ -59,6 +59,7 @@ Public Class ReportTemplateDisplayControl : Implements IHostGridViewControls : I
     ''' Hands the arguments to both children. Unlike Init, it creates no business object.
     ''' </summary>
     Public Sub SetSysArgs(ByVal sysArgs As ISystemArguments)
+        Me.mSysArgs = sysArgs
         Me.mPivotChartControl.SysArgs = sysArgs
         Me.mGridControl.SysArgs = sysArgs
         ' CanUseLinqAsSource captures LinqDisabled at this moment; LinqArgumentsRefresh checks
@@ -672,6 +673,7 @@ Public Class ReportTemplateDisplayControl : Implements IHostGridViewControls : I
                     .SaveReportCriteria()
                 End If
             End With
+            Return True
         End If
     End Function
 
@@ -737,6 +739,7 @@ Public Class ReportTemplateDisplayControl : Implements IHostGridViewControls : I
                 args = New SaveTemplateArgs(Me.BusinessObject)
                 RaiseEvent BeforeSaveTemplate(Me, args)
                 If args.Cancel Then
+                    Me.mBusinessObject = oldBusObj
                     Return False
                 Else
                     result = Me.BusinessObject.SaveRecord()
@@ -801,6 +804,7 @@ Public Class ReportTemplateDisplayControl : Implements IHostGridViewControls : I
                 tmp.Description = Me.Comments
                 args = New SaveTemplateArgs(tmp)
                 RaiseEvent BeforeSaveTemplate(Me, args)
+                If args.Cancel Then Return False
                 result = tmp.SaveRecord()
                 If result.Result = IMethodResult.MethodResultStatus.Successful Then
                     ' The control switches to the new record only after a successful save.
@@ -1228,6 +1232,10 @@ Public Class ReportTemplateDisplayControl : Implements IHostGridViewControls : I
         Finally
             If pcl IsNot Nothing Then
                 RemoveHandler pcl.CreateReportHeaderArea, AddressOf Me.pcl_CreateReportHeaderArea
+                If Not showPreview Then
+                    If pcl.PrintingSystem IsNot Nothing Then pcl.PrintingSystem.Dispose()
+                    pcl.Dispose()
+                End If
             End If
         End Try
 

@@ -75,6 +75,7 @@ Partial Public Class RsBaseLayoutEditControl
         Set(ByVal value As Boolean)
             If _IsDirty = value Then Return
             _IsDirty = value
+            RaiseEvent DirtyHasChanged()
         End Set
     End Property
 
@@ -258,6 +259,7 @@ Partial Public Class RsBaseLayoutEditControl
 
     Public Overridable Sub AddNew()
         DataObject.AddNew()
+        RecordId = Nothing
 
         Call SetUIData()
     End Sub

@@ -201,6 +201,7 @@ Public Class RsBtnLookUp
             ' the change event so that handlers see normal behaviour.
             mValue = Value
             mQueryInProgress = True
+            Try
             With Me.LblDisplayText
                 ' This path needs DataObject to be set, because OpenRecord is called for any value
                 ' that is not Nothing.
@@ -235,7 +236,9 @@ Public Class RsBtnLookUp
                     End If
                 End If
             End With
-            mQueryInProgress = False
+            Finally
+                mQueryInProgress = False
+            End Try
             evtEditValueChanged(Me, New System.EventArgs)
         End Set
     End Property
@@ -542,8 +545,8 @@ Public Class RsBtnLookUp
         Dim szOtherFields As String
         Dim cCon As New SqlClient.SqlConnection
         Dim szSearch As String = FindSQLCondition
-        szOtherFields = "[" & TextFieldName & "]"
-        If Len(FieldName2) > 0 AndAlso Not TextFieldName = "[" & FieldName2 & "]" Then
+        szOtherFields = If(Len(TextFieldName) > 0, "[" & TextFieldName & "]", "")
+        If Len(FieldName2) > 0 AndAlso Not TextFieldName = FieldName2 Then
             '' Both same, returns only one
             If Len(szOtherFields) > 0 Then
                 szOtherFields = szOtherFields & ","
@@ -630,6 +633,7 @@ Public Class RsBtnLookUp
                 Handles TxFind.EditValueChanged
         Dim szFoundValueText As String = ""
 
+        mFindText = TxFind.Text
         ' Skipped while the value is being set from code (see EditValue).
         If mQueryInProgress Then Return                           'Then value changing from code
         ' Nothing and "" compare equal here, so leaving both fields unset takes the Else branch.

@@ -125,6 +125,7 @@ Public Class RsFolderControl
             If ret = DialogResult.OK Then
                 EditValue = FolderBrowse.SelectedPath
             End If
+            FolderBrowse.Dispose()
             FolderBrowse = Nothing
         Catch ex As Exception
             MessageBoxShowErr(Me.Name & "." & System.Reflection.MethodInfo.GetCurrentMethod.Name, ex)

@@ -150,6 +150,13 @@ Public Class SMTPSettingsControl
     End Function
 
     Public Overrides Function ValidateSettings(showWarnings As Boolean) As Boolean
+        Try
+            Dim port As Integer = Me.SmtpPort
+        Catch ex As InvalidCastException
+            Return False
+        Catch ex As OverflowException
+            Return False
+        End Try
         Return True
 
     End Function

@@ -297,6 +297,7 @@ Public Class SQLServerLogin
         Catch ex As Exception
             ShowErr(Reflection.MethodBase.GetCurrentMethod.Name, ex)
         Finally
+            Cursor = Cursors.Default
         End Try
     End Sub
 

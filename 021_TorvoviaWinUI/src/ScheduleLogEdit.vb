@@ -204,6 +204,7 @@ Public Class ScheduleLogEdit
         End If
 
         'Do common New stuff
+        Me.DataObject = businessObject
         NewCommon(businessObject.SysArgs, listSource)
     End Sub
 

@@ -473,6 +473,7 @@ Public Class ScheduleLogListControl
                         Case DataRowState.Added, DataRowState.Modified
                             method = BusinessObject.OpenDataRow(row)
                             If method.Result <> IMethodResult.MethodResultStatus.Success Then
+                                objObjectEvents.CacheDrop()
                                 mSysArgs.ShowErr(Me, method)
                                 Return False
                             End If

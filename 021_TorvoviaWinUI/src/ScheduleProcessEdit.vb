@@ -107,6 +107,8 @@ Public Class ScheduleProcessEdit
             ' A record that fails to open leaves no window. The form is closed and disposed before
             ' Show is reached.
             If Not .OpenRecord(id) Then
+                objObjectEvents = Nothing
+                Application.Forms.Remove(Me)
                 Me.Close()
                 Me.Dispose()
                 Exit Sub
@@ -118,7 +120,9 @@ Public Class ScheduleProcessEdit
         Me.Show()
         ' Show runs Load, which sets the object icon first. This line then replaces it, so forms
         ' opened here end with the RadSchedule icon.
-        Me.Icon = System.Drawing.Icon.FromHandle(My.Resources.RadSchedule.GetHicon())
+        Using bmp As Bitmap = My.Resources.RadSchedule
+            Me.Icon = IconFromBitmap(bmp)
+        End Using
     End Sub
 
     Public Overrides Function SaveRecord() As Boolean
@@ -314,11 +318,29 @@ Public Class ScheduleProcessEdit
 #Region " Form Load/Show/Close "
     Private mListSource As IFormListHelper   'This can/should be used to Activate Tabs on this form.
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
+    Private Shared Function IconFromBitmap(ByVal bmp As Bitmap) As System.Drawing.Icon
+        Dim hIcon As IntPtr = bmp.GetHicon()
+        Try
+            Using tmp As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
+                Return DirectCast(tmp.Clone(), System.Drawing.Icon)
+            End Using
+        Finally
+            Try
+                DestroyIcon(hIcon)
+            Catch
+            End Try
+        End Try
+    End Function
+
 
     Private Sub ScheduleProcessEdit_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             ' Any failure loading the icon is ignored, and the current icon stays.
-            Me.Icon = System.Drawing.Icon.FromHandle(DirectCast(ObjectImageManager.LoadObjectImage(GetType(ScheduleProcess).Name), Bitmap).GetHicon)
+            Using bmp As Bitmap = DirectCast(ObjectImageManager.LoadObjectImage(GetType(ScheduleProcess).Name), Bitmap)
+                Me.Icon = IconFromBitmap(bmp)
+            End Using
         Catch
         End Try
     End Sub

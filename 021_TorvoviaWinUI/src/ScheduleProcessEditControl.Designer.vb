@@ -297,9 +297,9 @@ Partial Class ScheduleProcessEditControl
         Me.DtpStartDateTime.Properties.CalendarTimeEditing = DevExpress.Utils.DefaultBoolean.[True]
         Me.DtpStartDateTime.Properties.CalendarTimeProperties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(), New DevExpress.XtraEditors.Controls.EditorButton()})
         Me.DtpStartDateTime.Properties.CalendarTimeProperties.CloseUpKey = New DevExpress.Utils.KeyShortcut(System.Windows.Forms.Keys.F4)
-        Me.DtpStartDateTime.Properties.CalendarTimeProperties.DisplayFormat.FormatString = "dd.M.y hh:mm"
-        Me.DtpStartDateTime.Properties.CalendarTimeProperties.EditFormat.FormatString = "dd.M.y hh:mm"
-        Me.DtpStartDateTime.Properties.CalendarTimeProperties.Mask.EditMask = "dd.M.y hh:mm"
+        Me.DtpStartDateTime.Properties.CalendarTimeProperties.DisplayFormat.FormatString = "dd.M.y HH:mm"
+        Me.DtpStartDateTime.Properties.CalendarTimeProperties.EditFormat.FormatString = "dd.M.y HH:mm"
+        Me.DtpStartDateTime.Properties.CalendarTimeProperties.Mask.EditMask = "dd.M.y HH:mm"
         Me.DtpStartDateTime.Properties.CalendarTimeProperties.PopupBorderStyle = DevExpress.XtraEditors.Controls.PopupBorderStyles.[Default]
         Me.DtpStartDateTime.Properties.CalendarView = DevExpress.XtraEditors.Repository.CalendarView.Classic
         Me.DtpStartDateTime.Properties.NullDate = New Date(2099, 12, 31, 0, 0, 0, 0)

@@ -810,6 +810,7 @@ Public Class ScheduleProcessEditControl
                             frmSP.OpenForm(Id)
                             frmSP.Text = "Re-opened: " & frmSP.Text
                             frmSP = Nothing
+                            Return False
                         Else
                             ' Cancel leaves the panel dirty and returns False, so nothing is
                             ' reset.
@@ -922,8 +923,8 @@ Public Class ScheduleProcessEditControl
             .EditMask = "g"
             .DisplayFormat.FormatString = "g"
             With DirectCast(.VistaTimeProperties, RepositoryItem)
-                .DisplayFormat.FormatString = "dd.M.y hh:mm"
-                .EditFormat.FormatString = "dd.M.y hh:mm"
+                .DisplayFormat.FormatString = "dd.M.y HH:mm"
+                .EditFormat.FormatString = "dd.M.y HH:mm"
             End With
             ' NullText shows when the editor value is null.
             .NullText = "Never"
@@ -1092,11 +1093,10 @@ Public Class ScheduleProcessEditControl
 
             Select Case CType(ScheduleTimeIntervalId, ScheduleTimeInterval.ScheduleTimeIntervalIndex)
                 Case ScheduleTimeInterval.ScheduleTimeIntervalIndex.OneTime
-                    ' A One time job's next due date follows its start, offset by IntervalLength
-                    ' days. For example, start 10 Jun 09:00 with IntervalLength 1 gives 11 Jun
-                    ' 09:00. The interval spin has a minimum of 1 and is hidden for One time, so
-                    ' the offset is whatever value was loaded.
-                    NextDue = StartDateTime.AddDays(IntervalLength)
+                    ' A One time job's next due date is its start. For example, start 10 Jun
+                    ' 09:00 gives next due 10 Jun 09:00. The interval spin is hidden for One
+                    ' time and plays no part here.
+                    NextDue = StartDateTime
             End Select
 
         Catch ex As Exception

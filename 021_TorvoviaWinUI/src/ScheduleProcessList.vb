@@ -1,3 +1,4 @@
+Imports System.Runtime.InteropServices
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
 
@@ -76,10 +77,21 @@ Public Class ScheduleProcessList
     Private Sub ScheduleProcessList_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         Try
             ' A missing or unusable image leaves the default icon, and the form still loads.
-            Icon = Icon.FromHandle(CType(ObjectImageManager.LoadObjectImage(GetType(ScheduleProcess).Name), System.Drawing.Bitmap).GetHicon())
+            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(ScheduleProcess).Name), System.Drawing.Bitmap).GetHicon()
+            Try
+                Using tmpIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
+                    Icon = CType(tmpIcon.Clone(), System.Drawing.Icon)
+                End Using
+            Finally
+                DestroyIcon(hIcon)
+            End Try
         Catch
         End Try
     End Sub
+
+    <DllImport("user32.dll")>
+    Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+    End Function
 
     Private Sub ScheduleProcessList_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try

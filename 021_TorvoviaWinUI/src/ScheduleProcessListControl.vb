@@ -391,6 +391,7 @@ Public Class ScheduleProcessListControl
 
         Catch ex As Exception
 
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
 
         End Try
@@ -433,6 +434,7 @@ Public Class ScheduleProcessListControl
                             result = BusinessObject.OpenDataRow(row)
 
                             If result.Result <> Interfaces.IMethodResult.MethodResultStatus.OK Then
+                                objObjectEvents.CacheDrop()
                                 mSysArgs.ShowErr(Me, result)
                                 Return False
                             End If

@@ -351,7 +351,7 @@ Public Class StartUp
         ' Code executed later in startup class
         If CommandLineOptions.BackupDatabase = True Then
             If String.IsNullOrEmpty(CommandLineOptions.BackupFileName) Then
-                startUpArgs.BackupFileName = DefaultBackupFileName
+                startUpArgs.BackupFileName = String.Empty
             Else
                 startUpArgs.BackupFileName = CommandLineOptions.BackupFileName
             End If

@@ -68,7 +68,7 @@ Public Class StartupLoadingScreen
         If progressBar IsNot Nothing Then
             ' Percentage is used directly as a CSS width, so 45 gives "45%". Values outside 0-100
             ' are not clamped.
-            progressBar.Style.SetProperty("width", $"{ctx.Percentage}%")
+            progressBar.Style.SetProperty("width", $"{ctx.Percentage.ToString(System.Globalization.CultureInfo.InvariantCulture)}%")
         End If
     End Sub
 

@@ -6,6 +6,8 @@ Public Class StatisticCanvasLayoutList
 
 #Region " Class Variables "
     Private mSelectMessageID As Long
+
+    Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
 #End Region
 
 
@@ -81,7 +83,16 @@ Public Class StatisticCanvasLayoutList
     Private Sub StatisticCanvasLayoutList_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             ' A missing or unloadable image is ignored and the form keeps its default icon.
-            Me.Icon = Icon.FromHandle(CType(ObjectImageManager.LoadObjectImage(GetType(StatisticCanvasLayout).Name), Bitmap).GetHicon)
+            Using bmp As Bitmap = CType(ObjectImageManager.LoadObjectImage(GetType(StatisticCanvasLayout).Name), Bitmap)
+                Dim hIcon As IntPtr = bmp.GetHicon
+                Try
+                    Using tmpIcon As Icon = Icon.FromHandle(hIcon)
+                        Me.Icon = CType(tmpIcon.Clone(), Icon)
+                    End Using
+                Finally
+                    DestroyIcon(hIcon)
+                End Try
+            End Using
         Catch ex As Exception
         End Try
 

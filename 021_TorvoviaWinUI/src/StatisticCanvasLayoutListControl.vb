@@ -370,6 +370,7 @@ Partial Public Class StatisticCanvasLayoutListControl
                         ' Unchanged and deleted rows are skipped and are not saved here.
                         methodResult = BusinessObject.OpenDataRow(objDataRow)
                         If methodResult.Result <> IMethodResult.MethodResultStatus.Success Then
+                            objObjectEvents.CacheDrop()
                             mSysArgs.ShowErr(Me, methodResult)
                             Return False
                         End If

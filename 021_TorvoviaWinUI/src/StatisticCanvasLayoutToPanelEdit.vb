@@ -143,6 +143,7 @@ Partial Public Class StatisticCanvasLayoutToPanelEdit
         If businessObj Is Nothing Then
             Throw New ArgumentNullException("businessObject", "businessObject is null.")
         End If
+        DataObject = businessObj
         ' The business object must derive from BaseBusinessClass, because its SysArgs is read
         ' through that type.
         NewCommon(DirectCast(businessObj, BaseBusinessClass).SysArgs, listSource)

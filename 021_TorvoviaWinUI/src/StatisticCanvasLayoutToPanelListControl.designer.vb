@@ -151,7 +151,7 @@ Partial Public Class StatisticCanvasLayoutToPanelListControl
         'colStatisticIdName
         '
         Me.colStatisticIdName.Caption = "Statistic"
-        Me.colStatisticIdName.FieldName = "DrillDownStatisticId"
+        Me.colStatisticIdName.FieldName = "StatisticId"
         Me.colStatisticIdName.Name = "colStatisticIdName"
         Me.colStatisticIdName.OptionsColumn.AllowEdit = False
         Me.colStatisticIdName.Width = 1000

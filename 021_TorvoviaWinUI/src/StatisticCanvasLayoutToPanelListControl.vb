@@ -473,6 +473,7 @@ Public Class StatisticCanvasLayoutToPanelListControl
                         Case DataRowState.Added, DataRowState.Modified
                             theResult = BusinessObject.OpenDataRow(Row)
                             If theResult.Result <> IMethodResult.MethodResultStatus.Success Then
+                                Me.objObjectEvents.CacheDrop()
                                 mSysArgs.ShowErr(Me, theResult)
                                 Return False
                             End If

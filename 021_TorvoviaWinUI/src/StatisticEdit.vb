@@ -74,11 +74,21 @@ Public Class StatisticEdit
         End Try
     End Sub
 
+    <System.Runtime.InteropServices.DllImport("user32.dll")>
+    Private Shared Function DestroyIcon(hIcon As IntPtr) As Boolean
+    End Function
+
     Private Sub StatisticEdit_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             ' The icon comes from the Statistic object image. Any failure keeps the designer icon.
-            Me.Icon = System.Drawing.Icon.FromHandle(
-                CType(ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.Statistic).Name), Bitmap).GetHicon)
+            Using bmp As Bitmap = CType(ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.Statistic).Name), Bitmap)
+                Dim hIcon As IntPtr = bmp.GetHicon
+                Try
+                    Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+                Finally
+                    DestroyIcon(hIcon)
+                End Try
+            End Using
         Catch
         End Try
     End Sub
@@ -417,6 +427,7 @@ Public Class StatisticEdit
             Show()
         Else
             Close()
+            StatisticEdit_FormClosed(Me, New FormClosedEventArgs(CloseReason.None))
             Dispose()
         End If
     End Sub
@@ -510,8 +521,8 @@ Public Class StatisticEdit
                     Case IMethodResult.MethodResultStatus.ValidationFailed
                         mSysArgs.ShowErr(Me, rslt)
                         Return False ' NOTE: Early termination here
-                    ' On OK a second StatisticEdit opens on Me.Id, and this method carries on as
-                    ' for Success. On Cancel nothing more is saved.
+                    ' On OK a second StatisticEdit opens on Me.Id. Either way nothing more is
+                    ' saved and False is returned.
                     Case IMethodResult.MethodResultStatus.RecordExists
                         Dim result As DialogResult
                         result = MessageBoxShow(rslt.ErrorMessage &
@@ -525,6 +536,7 @@ Public Class StatisticEdit
                                 .OpenForm(Me.Id)
                                 .Text = "Re-opened: " & .Text
                             End With
+                            Return False
                         Else
                             Return False
                         End If
@@ -711,6 +723,7 @@ Public Class StatisticEdit
                 Case XtraTabPageStatisticFilters.Name
                     TabPageStatisticFilterRefresh()
                 Case XtraTabPageResult.Name
+                    If SavingParentRecord Then Return
                     If Me.IsDirty Then
                         If Not Me.SaveRecord Then
                             Return

@@ -46,10 +46,20 @@ Public Class StatisticFilterEdit
     Private Sub StatisticFilterEdit_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             ' If the icon cannot be loaded, the default icon is kept.
-            Me.Icon = Icon.FromHandle(DirectCast(ObjectImageManager.LoadObjectImage(GetType(StatisticFilter).Name), Bitmap).GetHicon())
+            Using bmp As Bitmap = DirectCast(ObjectImageManager.LoadObjectImage(GetType(StatisticFilter).Name), Bitmap)
+                Dim hIcon As IntPtr = bmp.GetHicon()
+                Using tmpIcon As Icon = Icon.FromHandle(hIcon)
+                    Me.Icon = DirectCast(tmpIcon.Clone(), Icon)
+                End Using
+                DestroyIcon(hIcon)
+            End Using
         Catch
         End Try
     End Sub
+
+    <System.Runtime.InteropServices.DllImport("user32.dll")>
+    Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+    End Function
 
     Private Sub StatisticFilterEdit_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Try
@@ -668,6 +678,7 @@ Public Class StatisticFilterEdit
         ' A record that cannot be opened closes and disposes the form, so it is never shown.
         If Not OpenRecord(id) Then
             Me.Close()
+            Call StatisticFilterEdit_FormClosed(Me, New FormClosedEventArgs(CloseReason.None))
             Me.Dispose()
         Else
             BaseTabsRefresh()

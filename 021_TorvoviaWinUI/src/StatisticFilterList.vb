@@ -7,6 +7,8 @@ Public Class StatisticFilterList
     ''' </summary>
     Private mSelectMessageID As Long
 
+    Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
+
     Public Sub New()
         ' Falls back to the shared SysArgsCommon arguments.
         MyClass.New(Core.BaseBusinessClass.SysArgsCommon)
@@ -76,7 +78,16 @@ Public Class StatisticFilterList
     Private Sub StatisticFilterList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ' A failed icon load is ignored and the default icon stays.
-            Me.Icon = System.Drawing.Icon.FromHandle(CType(Ctype(WinUI.ObjectImageManager.LoadObjectImage(GetType(Core.StatisticFilter).Name), Bitmap), Bitmap).GetHicon)
+            Using bmp As Bitmap = CType(WinUI.ObjectImageManager.LoadObjectImage(GetType(Core.StatisticFilter).Name), Bitmap)
+                Dim hIcon As IntPtr = bmp.GetHicon
+                Try
+                    Using tmpIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
+                        Me.Icon = CType(tmpIcon.Clone, System.Drawing.Icon)
+                    End Using
+                Finally
+                    DestroyIcon(hIcon)
+                End Try
+            End Using
         Catch
         End Try
     End Sub

@@ -409,8 +409,8 @@ Public Class StatisticFilterListControl
             ' Change notifications are cached, so other listeners see the delete only after
             ' CacheCommit. On failure the cache is dropped, and no notification goes out.
             objObjectEvents.CacheStart()
-            BusinessObject.EnforceDelete = True
-            objResult = BusinessObject.DeleteRecordsByIds(keys.ToArray, False, True, True)
+            BusinessObject.EnforceDelete = AllowEnforcedDelete And Not HideDeleted
+            objResult = BusinessObject.DeleteRecordsByIds(keys.ToArray, False, True, AllowEnforcedDelete And Not HideDeleted)
             If objResult.Result <> IMethodResult.MethodResultStatus.Success Then
                 objObjectEvents.CacheDrop()
                 mSysArgs.ShowErr(Me, objResult)
@@ -538,6 +538,7 @@ Public Class StatisticFilterListControl
                         Case DataRowState.Added, DataRowState.Modified
                             objResult = BusinessObject.OpenDataRow(loopDr)
                             If objResult.Result <> IMethodResult.MethodResultStatus.Success Then
+                                objObjectEvents.CacheDrop()
                                 mSysArgs.ShowErr(Me, objResult)
                                 Return False
                             End If
@@ -620,7 +621,7 @@ Public Class StatisticFilterListControl
                         For Each col As GridColumn In .Columns
                             If col.Visible Then
                                 Dim columnName As String = col.FieldName
-                                col.OptionsColumn.AllowEdit = False
+                                col.OptionsColumn.AllowEdit = True
 
                             End If
                         Next

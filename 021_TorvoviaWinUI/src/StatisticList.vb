@@ -80,10 +80,19 @@ Public Class StatisticList
     ''' </summary>
     Private Sub StatisticList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Me.Icon = System.Drawing.Icon.FromHandle(CType(Ctype(WinUI.ObjectImageManager.LoadObjectImage(GetType(Core.Statistic).Name), Bitmap), Bitmap).GetHicon)
+            Using bmp As Bitmap = CType(WinUI.ObjectImageManager.LoadObjectImage(GetType(Core.Statistic).Name), Bitmap)
+                Dim hIcon As IntPtr = bmp.GetHicon
+                Try
+                    Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone, System.Drawing.Icon)
+                Finally
+                    DestroyIcon(hIcon)
+                End Try
+            End Using
         Catch
         End Try
     End Sub
+
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
 
     Private Sub StatisticList_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try

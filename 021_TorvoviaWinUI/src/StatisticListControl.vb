@@ -102,8 +102,8 @@ Public Class StatisticListControl
                 mDrillDownStatistic.AddNew()
             End If
             With mDrillDownStatistic
-                If (.ID Is Nothing And Not IsDBNull(DrillDownStatisticId.Value)) OrElse CInt(.ID) <> DrillDownStatisticId.Value Then
-                    If DrillDownStatisticId = 0 Then
+                If (.ID Is Nothing AndAlso DrillDownStatisticId.HasValue) OrElse (.ID IsNot Nothing AndAlso CInt(.ID) <> DrillDownStatisticId.GetValueOrDefault()) Then
+                    If Not DrillDownStatisticId.HasValue Then
                         .AddNew()
                     Else
                         Dim mResult As IMethodResult = .OpenRecord(DrillDownStatisticId)
@@ -366,6 +366,7 @@ Public Class StatisticListControl
                 e.Valid = True
             End If
         Catch ex As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
         End Try
     End Sub
@@ -404,6 +405,7 @@ Public Class StatisticListControl
                     'Ensure the Get ID and Parent ID are pointed at the correct row.
                     mMethodResult = Me.BusinessObject.OpenDataRow(mRow)
                     If mMethodResult.Result <> IMethodResult.MethodResultStatus.Success Then
+                        objObjectEvents.CacheDrop()
                         mSysArgs.ShowErr(Me, mMethodResult)
                         Return False
                     End If
@@ -582,7 +584,7 @@ Public Class StatisticListControl
                             For Each nColumn As GridColumn In .Columns
                                 If nColumn.Visible Then
                                     Dim mColumnName As String = nColumn.FieldName
-                                    nColumn.OptionsColumn.AllowEdit = False
+                                    nColumn.OptionsColumn.AllowEdit = True
                                 End If
                             Next
                         End If

@@ -21,6 +21,8 @@ Public Class SubscriberQueryExampleEdit
     Private mdteCreatedDateTime As DateTime
     Private mwConcurTimeStamp() As Byte
 
+    Private Declare Auto Function DestroyIcon Lib "user32.dll" (hIcon As IntPtr) As Boolean
+
     Private Sub SubscriberQueryExampleEdit_AddButtonClicked(ByRef cancel As Boolean) Handles Me.AddButtonClicked
         AddNew()
     End Sub
@@ -64,7 +66,16 @@ Public Class SubscriberQueryExampleEdit
     Private Sub SubscriberQueryExampleEdit_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             ' If the icon cannot be loaded, the form keeps its default icon.
-            Me.Icon = Drawing.Icon.FromHandle(CType(ObjectImageManager.LoadObjectImage(GetType(SubscriberQueryExample).Name), Bitmap).GetHicon)
+            Using bmp As Bitmap = CType(ObjectImageManager.LoadObjectImage(GetType(SubscriberQueryExample).Name), Bitmap)
+                Dim hIcon As IntPtr = bmp.GetHicon
+                Try
+                    Using tmpIcon As Drawing.Icon = Drawing.Icon.FromHandle(hIcon)
+                        Me.Icon = CType(tmpIcon.Clone, Drawing.Icon)
+                    End Using
+                Finally
+                    DestroyIcon(hIcon)
+                End Try
+            End Using
         Catch
         End Try
     End Sub
@@ -319,6 +330,9 @@ Public Class SubscriberQueryExampleEdit
 
         ' When the record cannot be opened, the form is closed and disposed and never shown.
         If OpenRecord(id) = False Then
+            objObjectEvents = Nothing
+            mListSource = Nothing
+            Application.Forms.Remove(Me)
             Me.Close()
             Me.Dispose()
         Else

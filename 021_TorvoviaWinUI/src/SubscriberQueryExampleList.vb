@@ -1,3 +1,4 @@
+Imports System.Runtime.InteropServices
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
 
@@ -91,11 +92,21 @@ Public Class SubscriberQueryExampleList
         Try
             ' If the icon fails to load, the form keeps its default icon.
             Dim bitmap = CType(Torvovia.WinUI.ObjectImageManager.LoadObjectImage(GetType(SubscriberQueryExample).Name), Bitmap)
-            Me.Icon = Icon.FromHandle(bitmap.GetHicon)
+            Dim hIcon As IntPtr = bitmap.GetHicon
+            Try
+                Using tmpIcon As Icon = Icon.FromHandle(hIcon)
+                    Me.Icon = CType(tmpIcon.Clone(), Icon)
+                End Using
+            Finally
+                DestroyIcon(hIcon)
+            End Try
         Catch
         End Try
 
     End Sub
+
+    <DllImport("user32.dll")> Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+    End Function
 
     Private Sub SubscriberQueryExampleList_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Try

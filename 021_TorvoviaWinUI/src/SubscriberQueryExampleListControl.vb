@@ -296,8 +296,8 @@ Public Class SubscriberQueryExampleListControl
             End If
 
         Catch ex As Exception
-            ' An exception is shown, but e.Valid keeps whatever value it had when the
-            ' exception was thrown.
+            ' An exception is shown and the row is marked as not valid.
+            e.Valid = False
             Me.mSysArgs.ShowErr(Me, ex)
         End Try
     End Sub
@@ -338,6 +338,7 @@ Public Class SubscriberQueryExampleListControl
                             Case DataRowState.Added, DataRowState.Modified
                                 mResult = Me.BusinessObject.OpenDataRow(objDR)
                                 If mResult.Result <> IMethodResult.MethodResultStatus.OK Then
+                                    Me.objObjectEvents.CacheDrop()
                                     Me.mSysArgs.ShowErr(Me, mResult)
                                     Return False
                                 Else
@@ -410,7 +411,7 @@ Public Class SubscriberQueryExampleListControl
                             For Each fc As DevExpress.XtraGrid.Columns.GridColumn In g.Columns
                                 If fc.Visible Then
                                     Dim fN As String = fc.FieldName
-                                    fc.OptionsColumn.AllowEdit = False
+                                    fc.OptionsColumn.AllowEdit = True
                                 End If
                                 fc = Nothing
                             Next

@@ -284,7 +284,7 @@ Public Class SubscriptionDataDrivenControl
     Private Sub SubscriberQueryTest()
         With Me.gridSubscriberQueryTest
             .DataSource = Nothing
-            .DataSource = GetSubscriberQueryDataTable()
+            .DataSource = Core.Data.ExecuteDataTable(Me.mSysArgs, Nothing, SubscriberQuery)
         End With
     End Sub
 

@@ -5,6 +5,20 @@ Imports Torvovia.Interfaces
 Public Class SubscriptionEdit
   Private mListSource As IFormListHelper
 
+  Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
+
+  Private Shared Function IconFromBitmap(bmp As Bitmap) As Drawing.Icon
+    Dim hIcon As IntPtr = bmp.GetHicon
+    Try
+      Return CType(Drawing.Icon.FromHandle(hIcon).Clone, Drawing.Icon)
+    Finally
+      Try
+        DestroyIcon(hIcon)
+      Catch
+      End Try
+    End Try
+  End Function
+
   Private Sub SubscriptionEdit_AddButtonClicked(ByRef cancel As Boolean) Handles Me.AddButtonClicked
     EditCtrl.AddNew()
   End Sub
@@ -46,7 +60,7 @@ Public Class SubscriptionEdit
   Private Sub SubscriptionEdit_Load(sender As Object, e As EventArgs) Handles Me.Load
     Try
       ' A missing or unreadable image leaves the default icon.
-      Me.Icon = Drawing.Icon.FromHandle(CType(ObjectImageManager.LoadObjectImage(GetType(Subscription).Name), Bitmap).GetHicon)
+      Me.Icon = IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(Subscription).Name), Bitmap))
     Catch
     End Try
   End Sub
@@ -188,7 +202,7 @@ Public Class SubscriptionEdit
     End With
     Me.Show()
     ' This icon replaces the one set in Load.
-    Me.Icon = Drawing.Icon.FromHandle(My.Resources.RadSchedule.GetHicon)
+    Me.Icon = IconFromBitmap(My.Resources.RadSchedule)
   End Sub
   Private Sub ListControlsLoad()
     Dim ftpFa As FtpAccess.FilterArguments
@@ -739,7 +753,7 @@ Public Class SubscriptionEdit
       .ReportCriteriaControlFilterArgumentID = ReportCriteriaControlFilterArgumentID
       .DeletedDate = OutputSubscriptionDeletedDate
       .ConcurTimeStamp = OutputSubscriptionConcurTimeStamp
-      .FTPAccessId = FTPAccessId
+      .FTPAccessId = If(FTPAccessId = 0, -1, FTPAccessId)
       .CustomCriteria = GenericReportCriteriaControl1.GetCriteriaXML
     End With
   End Sub
@@ -853,7 +867,7 @@ Public Class SubscriptionEdit
                                                             MessageBoxIcon.Question)
             If dlgResult = DialogResult.OK Then
               Dim userCtrl As New OutputSubscriptionEdit(mSysArgs)
-              userCtrl.OpenForm(CInt(Id))
+              userCtrl.OpenForm(OutputSubscriptionId)
               userCtrl.Text = "Re-opened: " + userCtrl.Text
               userCtrl = Nothing
             Else

@@ -7,6 +7,8 @@ Public Class SubscriptionList
 
     Dim mSelectMessageID As Long
 
+    Private Declare Auto Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     Public Sub New()
         ' Uses the shared arguments, so this throws if SysArgsCommon is Nothing.
         Me.New(Torvovia.Core.BaseBusinessClass.SysArgsCommon)
@@ -91,7 +93,16 @@ Public Class SubscriptionList
     Private Sub SubscriptionList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ' A missing or unconvertible image leaves the default icon.
-            Me.Icon = System.Drawing.Icon.FromHandle(CType(ObjectImageManager.LoadObjectImage(GetType(Subscription).Name), Bitmap).GetHicon)
+            Using bmp As Bitmap = CType(ObjectImageManager.LoadObjectImage(GetType(Subscription).Name), Bitmap)
+                Dim hIcon As IntPtr = bmp.GetHicon
+                Try
+                    Using tmpIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
+                        Me.Icon = CType(tmpIcon.Clone(), System.Drawing.Icon)
+                    End Using
+                Finally
+                    DestroyIcon(hIcon)
+                End Try
+            End Using
         Catch
             'Ignore Errors
         End Try

@@ -59,7 +59,7 @@ Public Class SubscriptionListControl
         Me.AllowEnforcedDelete = sysArgs.CoreApp.CurrentAppUser.IsTorvoviaUser
 
         LoadListControls()
-        Me.AllowEnforcedDelete = True
+        Me.AllowEnforcedDelete = sysArgs.CoreApp.CurrentAppUser.IsTorvoviaUser
 
         ' Load the initial data
         If Me.EnableAutoDataLoading = True Then
@@ -524,6 +524,7 @@ Public Class SubscriptionListControl
                         objResult = Me.BusinessObject.OpenDataRow(objDataRow)
 
                         If objResult.Result <> IMethodResult.MethodResultStatus.Success Then
+                            objObjectEvents.CacheDrop()
                             mSysArgs.ShowErr(Me, objResult)
                             Return False
                         End If
@@ -630,7 +631,7 @@ Public Class SubscriptionListControl
                                 For Each objColumn As GridColumn In .Columns
                                     If objColumn.Visible Then
                                         strColName = objColumn.FieldName
-                                        objColumn.OptionsColumn.AllowEdit = False
+                                        objColumn.OptionsColumn.AllowEdit = True
                                     End If
                                 Next
                             End If
@@ -863,10 +864,10 @@ Public Class SubscriptionListControl
                     intRunCount += 1
                 End If
             Next
-            If intRunCount > 0 Then
-                RaiseEvent RunNowCompleted()
-            End If
         Next
+        If intRunCount > 0 Then
+            RaiseEvent RunNowCompleted()
+        End If
         Me.CheckForChangesAndRefreshData()
         Me.GridView.FocusedRowHandle = intSelectedRowIndex
         Try

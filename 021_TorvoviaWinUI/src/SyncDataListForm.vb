@@ -98,7 +98,7 @@ Public Class SyncDataListForm
 
     Private Sub GridControlDataSync_Refresh()
 
-        ' Exceptions here are swallowed, so the callers' error handlers never report binding
+        ' Exceptions here are passed on, so the callers' error handlers report binding
         ' failures.
         Try
             With Me.GridControlDataSync
@@ -108,7 +108,7 @@ Public Class SyncDataListForm
                 .DataSource = LookUpEditDataTables.EditValue
             End With
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 

@@ -199,7 +199,7 @@ Public Class ToolsSettingsControl
 
             ' For example, TableName='Orders' AND IndexName='IX_Date' AND ColumnName='OrderDate'.
             ' The same text is printed in the result line.
-            filter = String.Format("TableName='{0}' AND IndexName='{1}' AND ColumnName='{2}'", tableName, indexName, compareColumn)
+            filter = String.Format("TableName='{0}' AND IndexName='{1}' AND ColumnName='{2}'", tableName.Replace("'", "''"), indexName.Replace("'", "''"), compareColumn.Replace("'", "''"))
 
             Dim drCompareWith() As DataRow = dt2.Select(filter)
 

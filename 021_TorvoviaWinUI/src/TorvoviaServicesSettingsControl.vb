@@ -199,6 +199,7 @@ Public Class TorvoviaServicesSettingsControl
             Dim currentConnName As String = ConnectionStringName
 
             With Me.ComboBoxEditConnectionStringName.Properties
+                .Items.Clear()
                 For Each dr As DataRow In ds.Tables(0).Rows
                     .Items.Add(CStr(dr(0)))
                 Next

@@ -56,11 +56,24 @@ Partial Public Class TranslatableControlEdit
         ' Set icon based on BaseName of business class.
         Try
             ' If the image cannot be loaded or converted, the form keeps its default icon.
-            Me.Icon = Icon.FromHandle(CType(ObjectImageManager.LoadObjectImage(GetType(Core.TranslatableControl).Name), System.Drawing.Bitmap).GetHicon())
+            Using bmp As System.Drawing.Bitmap = CType(ObjectImageManager.LoadObjectImage(GetType(Core.TranslatableControl).Name), System.Drawing.Bitmap)
+                Dim hIcon As IntPtr = bmp.GetHicon()
+                Try
+                    Using tmpIcon As Icon = Icon.FromHandle(hIcon)
+                        Me.Icon = CType(tmpIcon.Clone(), Icon)
+                    End Using
+                Finally
+                    DestroyIcon(hIcon)
+                End Try
+            End Using
         Catch ex As Exception
             ' ignore
         End Try
     End Sub
+
+    <System.Runtime.InteropServices.DllImport("user32.dll")>
+    Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+    End Function
 
     Private Sub TranslatableControlEdit_IdChanged(ByVal value As Object) _
         Handles Me.IdChanged
@@ -160,6 +173,7 @@ Partial Public Class TranslatableControlEdit
 
         ' Initialization code.
         NewCommon(CType(businessObject, Core.BaseBusinessClass).SysArgs, listSource)
+        EditRecordControl.DataObject = businessObject
 
     End Sub
     Private Sub NewCommon(ByVal sysArgs As Interfaces.ISystemArguments, ByVal listSource As IFormListHelper)
@@ -170,8 +184,8 @@ Partial Public Class TranslatableControlEdit
 
         ' Set the EditRecordControl for this form.
         EditRecordControl = TranslatableControlLayoutEditControl1
-        ' The editor always starts with a new TranslatableControl built from sysArgs. A business
-        ' object passed to a constructor only supplies its SysArgs.
+        ' The editor starts with a new TranslatableControl built from sysArgs. A constructor given
+        ' a business object then initialises the editor with that object.
         EditRecordControl.Init(New Core.TranslatableControl(sysArgs))
 
         objObjectEvents = sysArgs.ObjectEvents
@@ -226,6 +240,7 @@ Partial Public Class TranslatableControlEdit
             ' so the caller never sees a window for that id.
             If Not (Me.EditRecordControl.OpenRecord(id)).Result = Interfaces.IMethodResult.MethodResultStatus.Success Then
                 Me.Close()
+                Application.Forms.Remove(Me)
                 Me.Dispose()
                 Exit Sub
             End If

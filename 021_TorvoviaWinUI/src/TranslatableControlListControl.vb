@@ -312,6 +312,7 @@ Public Class TranslatableControlListControl
                     End Select
                     oRes = BusinessObject.OpenDataRow(r)
                     If oRes.Result <> Interfaces.IMethodResult.MethodResultStatus.OK Then
+                        objObjectEvents.CacheDrop()
                         mSysArgs.ShowErr(Me, oRes)
                         Return False
                     End If
@@ -384,7 +385,7 @@ Public Class TranslatableControlListControl
                             For Each column In .Columns
                                 If column.Visible Then
                                     Dim strColumnName As String = column.FieldName
-                                    column.OptionsColumn.AllowEdit = False
+                                    column.OptionsColumn.AllowEdit = True
                                 End If
                                 column = Nothing
                             Next

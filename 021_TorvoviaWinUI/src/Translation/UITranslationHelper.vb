@@ -121,10 +121,12 @@ Namespace Translation
                             ElseIf TypeOf ChildControlList Is Collections.ICollection Then
                                 Dim childControlCollection As Collections.ICollection = ChildControlList
                                 If childControlCollection.Count > 0 Then
-                                    For intCount As Integer = childControlCollection.Count - 1 To 0 Step -1
-                                        If TypeOf childControlCollection(intCount) Is Windows.Forms.Control Then
+                                    Dim childControlArray(childControlCollection.Count - 1) As Object
+                                    childControlCollection.CopyTo(childControlArray, 0)
+                                    For intCount As Integer = childControlArray.Length - 1 To 0 Step -1
+                                        If TypeOf childControlArray(intCount) Is Windows.Forms.Control Then
                                             'iterate over the child control now, passing in this control.
-                                            walkFoundAction.Invoke(CType(childControlCollection(intCount), Windows.Forms.Control))
+                                            walkFoundAction.Invoke(CType(childControlArray(intCount), Windows.Forms.Control))
                                         End If
                                     Next
                                 End If

@@ -9,6 +9,8 @@ Imports System.ComponentModel.DataAnnotations
 Public Class TranslationTextList
     Inherits Torvovia.WinUI.BaseForms.BaseListForm
 
+    Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
+
     ''' <summary>
     ''' Falls back to the shared common system arguments.
     ''' </summary>
@@ -100,7 +102,16 @@ Public Class TranslationTextList
 
         Try
             ' A missing or unloadable image is ignored, and the form keeps its default icon.
-            Me.Icon = System.Drawing.Icon.FromHandle(CType(ObjectImageManager.LoadObjectImage(GetType(Core.TranslationText).Name), System.Drawing.Bitmap).GetHicon())
+            Using bmp As System.Drawing.Bitmap = CType(ObjectImageManager.LoadObjectImage(GetType(Core.TranslationText).Name), System.Drawing.Bitmap)
+                Dim hIcon As IntPtr = bmp.GetHicon()
+                Try
+                    Using tmpIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
+                        Me.Icon = CType(tmpIcon.Clone(), System.Drawing.Icon)
+                    End Using
+                Finally
+                    DestroyIcon(hIcon)
+                End Try
+            End Using
         Catch
         End Try
 

@@ -90,7 +90,7 @@ Partial Class TranslationTextListControl
         '
         'CheckEditHideDeleted
         '
-        Me.CheckEditHideDeleted.Location = New System.Drawing.Point(3627, 4)
+        Me.CheckEditHideDeleted.Location = New System.Drawing.Point(863, 4)
         Me.CheckEditHideDeleted.Size = New System.Drawing.Size(93, 20)
         '
         'loadingGroup

@@ -394,6 +394,7 @@ Public Class TranslationTextListControl
                         Case DataRowState.Added, DataRowState.Modified
                             openRecordResult = Me.BusinessObject.OpenDataRow(row)
                             If openRecordResult.Result <> IMethodResult.MethodResultStatus.Success Then
+                                Me.objObjectEvents.CacheDrop()
                                 mSysArgs.ShowErr(Me, openRecordResult)
                                 Return False
                             End If
@@ -467,7 +468,7 @@ Public Class TranslationTextListControl
                             For Each col As DevExpress.XtraGrid.Columns.GridColumn In .Columns
                                 If col.Visible Then
                                     fieldName = col.FieldName
-                                    col.OptionsColumn.AllowEdit = False
+                                    col.OptionsColumn.AllowEdit = True
                                 End If
                             Next
                         End If
@@ -796,6 +797,8 @@ Public Class TranslationTextListControl
                                 ' ignoring case, is deleted.
                                 If values(0).ToUpper = values(1).ToUpper Then
                                     rec.DeleteRecord(rec.ID)
+                                    count += 1
+                                    Continue For
                                 End If
                             End If
                             rec.ReplaceText = values(1)
@@ -814,8 +817,7 @@ Public Class TranslationTextListControl
                             methodResult = rec.SaveRecord
                             ' The first failed save stops the import. Lines before it stay saved.
                             If methodResult.Result <> IMethodResult.MethodResultStatus.Success Then
-                                mSysArgs.ShowErr(Me, methodResult.ErrorMessage)
-                                Exit Sub
+                                Throw New ApplicationException(methodResult.ErrorMessage)
                             End If
 
                         End If

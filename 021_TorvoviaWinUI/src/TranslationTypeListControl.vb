@@ -318,6 +318,7 @@ Public Class TranslationTypeListControl
             End If
 
         Catch ex As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
         End Try
     End Sub
@@ -353,6 +354,7 @@ Public Class TranslationTypeListControl
                             Dim text As IMethodResult = BusinessObject.OpenDataRow(dRow)
 
                             If text.Result <> IMethodResult.MethodResultStatus.OK Then
+                                objObjectEvents.CacheDrop()
                                 mSysArgs.ShowErr(Me, text)
                                 Return False
                             End If

@@ -293,6 +293,16 @@ Public Class ListControlTypeEditor
 
 	End Function
 
+	Private Shared Function GetLoadableTypes(ByVal asm As Assembly) As Type()
+
+		Try
+			Return asm.GetTypes()
+		Catch ex As ReflectionTypeLoadException
+			Return ex.Types.Where(Function(t) t IsNot Nothing).ToArray()
+		End Try
+
+	End Function
+
 	''' <summary>
 	''' Adds every strict subclass of BaseListControl, excluding BaseListControl itself. Types
 	''' keep assembly load order and GetTypes order, unsorted.
@@ -324,11 +334,11 @@ Public Class ListControlTypeEditor
 				blnGo = True
 			End If
 			If blnGo Then
-				' GetTypes throws when some types cannot load. The empty catch skips that
-				' whole assembly and moves on to the next.
+				' Types that cannot load are left out and the rest of the assembly is still
+				' scanned. The empty catch skips an assembly only on any other failure.
 				Try
 					' Get every matching type in the assembly
-					Dim q = From t In aL.GetTypes()
+					Dim q = From t In GetLoadableTypes(aL)
 							Where t.IsSubclassOf(GetType(BaseListControl))
 					' The query is deferred: Count runs GetTypes once and the loop below runs
 					' it again.
@@ -442,6 +452,16 @@ Public Class BOTypeEditor
 
 	End Function
 
+	Private Shared Function GetLoadableTypes(ByVal asm As Assembly) As Type()
+
+		Try
+			Return asm.GetTypes()
+		Catch ex As ReflectionTypeLoadException
+			Return ex.Types.Where(Function(t) t IsNot Nothing).ToArray()
+		End Try
+
+	End Function
+
 	Private Sub ListBoxAddItems(ByVal context As System.ComponentModel.ITypeDescriptorContext, ByVal lstBox As System.Windows.Forms.ListBox)
 
 		Dim sb As StringBuilder
@@ -471,7 +491,7 @@ Public Class BOTypeEditor
 				End If
 				If blnGo Then
 					' Get every matching type in the assembly
-					Dim q = From t In aL.GetTypes()
+					Dim q = From t In GetLoadableTypes(aL)
 							Where t.IsSubclassOf(GetType(Torvovia.Core.BaseBusinessClass))
 					If q.Count > 0 Then   ' there is at least one business class
 						sb.Length = 0

@@ -961,7 +961,7 @@ Partial Public Class UIHelper
 
             ' Scans row positions 0 to RowCount - 1 in display order; the first match wins.
             For iRowHandle As Integer = 0 To view.RowCount - 1 Step 1
-                If view.GetRowCellValue(iRowHandle, fieldName).Equals(value) Then
+                If view.GetRowCellValue(iRowHandle, fieldName) IsNot Nothing AndAlso view.GetRowCellValue(iRowHandle, fieldName).Equals(value) Then
                     rHandle = iRowHandle
                     Exit For
                 End If
@@ -980,7 +980,7 @@ Partial Public Class UIHelper
             Dim rHandle As Integer = Integer.MinValue
 
             For iRowHandle As Integer = 0 To view.RowCount - 1 Step 1
-                If view.GetRowCellValue(iRowHandle, fieldName).Equals(value) Then
+                If view.GetRowCellValue(iRowHandle, fieldName) IsNot Nothing AndAlso view.GetRowCellValue(iRowHandle, fieldName).Equals(value) Then
                     rHandle = iRowHandle
                     Exit For
                 End If
@@ -999,7 +999,7 @@ Partial Public Class UIHelper
             Dim rHandle As Integer = Integer.MinValue
 
             For iRowHandle As Integer = 0 To view.RowCount - 1 Step 1
-                If view.GetRowCellValue(iRowHandle, fieldName).Equals(value) Then
+                If view.GetRowCellValue(iRowHandle, fieldName) IsNot Nothing AndAlso view.GetRowCellValue(iRowHandle, fieldName).Equals(value) Then
                     rHandle = iRowHandle
                     Exit For
                 End If
@@ -1018,7 +1018,7 @@ Partial Public Class UIHelper
             Dim rHandle As Integer = Integer.MinValue
 
             For iRowHandle As Integer = 0 To view.RowCount - 1 Step 1
-                If view.GetRowCellValue(iRowHandle, fieldName).Equals(value) Then
+                If view.GetRowCellValue(iRowHandle, fieldName) IsNot Nothing AndAlso view.GetRowCellValue(iRowHandle, fieldName).Equals(value) Then
                     rHandle = iRowHandle
                     Exit For
                 End If
@@ -1294,7 +1294,7 @@ Partial Public Class UIHelper
             .DefaultExt = "png"
             ' The default type is PNG. GIF is handled below but can only be reached through the
             ' overload that takes a file name.
-            .Filter = "Image PNG|*.png|Image JPEG|*.jpg;*.jpeg|Excel Workbook (*.xlsx)|*.xlsx|Excel 97-2003 Workbook (*.xls)|*.xls|PDF Document (*.pdf)|*.pdf|Plain Text (*.txt)|*.txt|Html File (*.htm)|*.htm;*.html"
+            .Filter = "Image PNG|*.png|Image JPEG|*.jpg;*.jpeg|Excel Workbook (*.xlsx)|*.xlsx|Excel 97-2003 Workbook (*.xls)|*.xls|PDF Document (*.pdf)|*.pdf|Html File (*.htm)|*.htm;*.html"
             .Title = "Export Chart As"
             .OverwritePrompt = True
             .InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
@@ -1804,7 +1804,10 @@ Partial Public Class UIHelper
             chart.ExportToImage(imageStream, imageFormat)
             ' Rewinds so FromStream reads what the export has just written.
             imageStream.Seek(0, SeekOrigin.Begin)
-            Dim returnimage As System.Drawing.Image = System.Drawing.Image.FromStream(imageStream)
+            Dim returnimage As System.Drawing.Image
+            Using streamImage As System.Drawing.Image = System.Drawing.Image.FromStream(imageStream)
+                returnimage = New System.Drawing.Bitmap(streamImage)
+            End Using
             imageStream.Close()
             Return returnimage
         End Using
@@ -1902,6 +1905,7 @@ Partial Public Class UIHelper
             ' A modal form blocks until it is closed.
             If showModal Then
                 .ShowDialog()
+                .Dispose()
             Else
                 .Show()
             End If

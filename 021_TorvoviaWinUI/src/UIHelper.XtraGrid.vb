@@ -175,7 +175,7 @@ Partial Public Class UIHelper
                 If dt Is Nothing Then Return Nothing
 
                 Dim dv As New DataView(dt)
-                dv.RowFilter = view.ActiveFilter.Expression
+                dv.RowFilter = DevExpress.Data.Filtering.CriteriaToWhereClauseHelper.GetDataSetWhere(view.ActiveFilterCriteria)
                 Return dv
             End If
 
@@ -475,14 +475,18 @@ Partial Public Class UIHelper
                 chart.ExportToImage(imageStream, imageFormat)
                 ' Rewinds so FromStream reads what the export has just written.
                 imageStream.Seek(0, SeekOrigin.Begin)
-                Dim returnimage As System.Drawing.Image = System.Drawing.Image.FromStream(imageStream)
+                Dim returnimage As System.Drawing.Image
+                Using streamImage As System.Drawing.Image = System.Drawing.Image.FromStream(imageStream)
+                    returnimage = New System.Drawing.Bitmap(streamImage)
+                End Using
                 imageStream.Close()
                 Return returnimage
             End Using
         End Function
         Public Shared Sub CopyChartToClipboard(ByVal chart As ChartControl)
-            Dim c As System.Drawing.Image = GetImageFromChart(chart)
-            Clipboard.SetImage(c)
+            Using c As System.Drawing.Image = GetImageFromChart(chart)
+                Clipboard.SetImage(c)
+            End Using
         End Sub
 #End Region
 
@@ -520,7 +524,9 @@ Partial Public Class UIHelper
                     Return String.Empty
                 ElseIf Not .SummaryItem.DisplayFormat.Contains("(") Then
                     If Not String.IsNullOrEmpty(.DisplayFormat.FormatString) Then
-                        Return String.Format("{0} ({1})", .DisplayFormat.FormatString, .SummaryItem.SummaryType.ToString())
+                        Dim fmt As String = .DisplayFormat.FormatString
+                        If Not fmt.Contains("{") Then fmt = "{0:" & fmt & "}"
+                        Return String.Format("{0} ({1})", fmt, .SummaryItem.SummaryType.ToString())
                     Else
                         Dim items() As String = .SummaryItem.DisplayFormat.Split(New Char() {"="c})
                         If items.Length > 1 Then

@@ -396,22 +396,10 @@ namespace DevExpress.XtraGrid.Views.Base
         public void ApplyFindFilter(string text) { FindFilterText = text ?? ""; ApplyFilterCore(); }
         public void ShowFindPanel() { OptionsFind.AlwaysVisible = true; }
         public void HideFindPanel() { FindFilterText = ""; ApplyFilterCore(); }
-        // Turns the criteria language's common forms into a DataView row filter.
-        static string ToRowFilter(string criteria)
-        {
-            var s = criteria ?? "";
-            s = Regex.Replace(s, @"(?i)\bContains\(\s*(\[[^\]]+\])\s*,\s*'([^']*)'\s*\)", "$1 LIKE '%$2%'");
-            s = Regex.Replace(s, @"(?i)\bStartsWith\(\s*(\[[^\]]+\])\s*,\s*'([^']*)'\s*\)", "$1 LIKE '$2%'");
-            s = Regex.Replace(s, @"(?i)\bEndsWith\(\s*(\[[^\]]+\])\s*,\s*'([^']*)'\s*\)", "$1 LIKE '%$2'");
-            s = Regex.Replace(s, @"(?i)\bIsNullOrEmpty\(\s*(\[[^\]]+\])\s*\)", "($1 IS NULL OR $1 = '')");
-            s = Regex.Replace(s, @"(?i)\bIsNull\(\s*(\[[^\]]+\])\s*\)", "$1 IS NULL");
-            s = Regex.Replace(s, @"(?i)\bNot\s+(\[[^\]]+\])\s+Is\s+Null", "$1 IS NOT NULL");
-            return s;
-        }
         void ApplyFilterCore()
         {
             var parts = new List<string>();
-            if (filterEnabled && !string.IsNullOrWhiteSpace(filter)) parts.Add("(" + ToRowFilter(filter) + ")");
+            if (filterEnabled && !string.IsNullOrWhiteSpace(filter)) parts.Add("(" + DevExpress.Data.Filtering.CriteriaToWhereClauseHelper.GetDataSetWhere(filter) + ")");
             if (!string.IsNullOrWhiteSpace(FindFilterText))
             {
                 var t = FindFilterText.Replace("'", "''").Replace("[", "[[]").Replace("%", "[%]").Replace("*", "[*]");

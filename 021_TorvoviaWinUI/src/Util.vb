@@ -54,10 +54,10 @@ Public NotInheritable Class Util
         ' Text that is not valid Base64 throws FormatException here instead of returning
         ' Nothing.
         Dim bytes() As Byte = Convert.FromBase64String(imageEncodedString)
-        Using mStream As New IO.MemoryStream(bytes)
-            mStream.Position = 0
-            img = Drawing.Image.FromStream(mStream)
-        End Using
+        ' The image reads from this stream for its whole lifetime, so the stream is left open.
+        Dim mStream As New IO.MemoryStream(bytes)
+        mStream.Position = 0
+        img = Drawing.Image.FromStream(mStream)
         Return img
 
     End Function
@@ -69,10 +69,14 @@ Public NotInheritable Class Util
         Dim source As String = System.Windows.Forms.Application.ProductName
         ' Checking for and creating an event source needs administrative rights, and the
         ' source is registered under the Application log.
-        If Not System.Diagnostics.EventLog.SourceExists(source) Then
-            System.Diagnostics.EventLog.CreateEventSource(source, "Application")
-        End If
-        System.Diagnostics.EventLog.WriteEntry(source, message, logType)
+        Try
+            If Not System.Diagnostics.EventLog.SourceExists(source) Then
+                System.Diagnostics.EventLog.CreateEventSource(source, "Application")
+            End If
+            System.Diagnostics.EventLog.WriteEntry(source, message, logType)
+        Catch ex As System.Security.SecurityException
+            ' Without the needed rights the entry is not written.
+        End Try
     End Sub
 
     Public Shared Sub DebugShowPropertyGrid(ByVal selectedObject As Object, _
@@ -85,6 +89,7 @@ Public NotInheritable Class Util
         pg.SelectedObject = selectedObject
         If showModal Then
             f.ShowDialog()
+            f.Dispose()
         Else
             f.Show()
         End If

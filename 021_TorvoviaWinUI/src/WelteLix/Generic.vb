@@ -368,6 +368,7 @@ Public Class Generic
         If datTable IsNot Nothing Then Torvovia.Core.Data.AddItemToDataTable(datTable, e)
         With ctrl
             .DataSource = datTable
+            If datTable Is Nothing Then Exit Sub
             ' A one-column table uses that same column for both display and value.
             If datTable.Columns.Count = 1 Then
                 .DisplayMember = datTable.Columns(0).ColumnName
@@ -793,7 +794,7 @@ Public Class Generic
        ctrl As LookUpEdit,
        columnName As String) As Object
 
-        Dim dr As DataRow = CType(ctrl.GetSelectedDataRow(), DataRow)
+        Dim dr As DataRowView = CType(ctrl.GetSelectedDataRow(), DataRowView)
 
         If dr Is Nothing Then
             Return Nothing
@@ -836,7 +837,7 @@ Public Class Generic
                             For Index = 0 To Count
                                 DR = CType(.Items(Index), DataRowView).Row
                                 If DR.Item(0).GetType.ToString.Equals("System.String") Then
-                                    If Index = value Then
+                                    If CStr(DR.Item(0)) = CStr(value) Then
                                         .SelectedIndex = Index
                                         Exit For
                                     End If
@@ -928,6 +929,7 @@ Public Class Generic
             End If
         Catch ex As Exception
             ShowErr(ex)
+            Exit Sub
         End Try
 
         With ctrl

@@ -231,7 +231,7 @@ Public Class GenericCheckedListControl
             Dim reccount As Integer = m2mdata.RecordCountByFilterArguments(filterargs)
             If reccount > 0 Then
                 Dim res As Interfaces.IMethodResult = m2mdata.DeleteRecordsByFilterArguments(filterargs, False, True)
-                If res.Result = Interfaces.IMethodResult.MethodResultStatus.Success Then
+                If res.Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then
                     errMsg = res.ErrorMessage
                     Return False
                 End If

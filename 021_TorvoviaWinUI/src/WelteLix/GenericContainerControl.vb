@@ -564,7 +564,9 @@ Namespace WelteLix
         ' Width fits MaxLength capital X's plus 6 pixels, capped at 1000. If X measures 8 pixels,
         ' MaxLength 20 gives 166.
         s = New String("X"c, cp.MaxLength)
-        w = CInt(ContainerControl.CreateGraphics.MeasureString(s, ctrl.Font).Width + 6)
+        Using g As System.Drawing.Graphics = ContainerControl.CreateGraphics
+          w = CInt(g.MeasureString(s, ctrl.Font).Width + 6)
+        End Using
         If w > 1000 Then
           w = 1000
         End If
@@ -596,7 +598,9 @@ Namespace WelteLix
         ctrl.MaxLength = cp.MaxLength
         ' Same sizing rule as AddTextEdit.
         s = New String("X"c, cp.MaxLength)
-        w = CInt(ContainerControl.CreateGraphics.MeasureString(s, ctrl.Font).Width + 6)
+        Using g As System.Drawing.Graphics = ContainerControl.CreateGraphics
+          w = CInt(g.MeasureString(s, ctrl.Font).Width + 6)
+        End Using
         If w > 1000 Then
           w = 1000
         End If

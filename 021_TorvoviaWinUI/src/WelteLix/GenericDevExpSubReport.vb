@@ -49,6 +49,7 @@ Public Class GenericDevExpSubReport
                 .Text = ex.ToString
                 .Visible = True
             End With
+            subReport.ReportSource = Me
         End Try
 
     End Sub
@@ -227,11 +228,12 @@ Public Class GenericDevExpSubReport
             .Height = grpHeaderBand.Height
             .Text = textValue
 
-            ' Only the first header label keeps the full band height. Later labels are shortened
-            ' by _headerY, so every label's bottom edge meets the band bottom. firstcol is never
+            ' Every header label is shortened by _headerY, so every label's bottom edge meets the
+            ' band bottom. firstcol is never
             ' reset.
             If firstcol = True Then
                 .TopF = _headerY
+                .Height = .Height - _headerY
                 firstcol = False
             Else
                 .TopF = _headerY 'drop down as the next line will have a carriage return 

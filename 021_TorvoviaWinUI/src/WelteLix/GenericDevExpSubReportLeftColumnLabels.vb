@@ -15,6 +15,10 @@ Public Class GenericDevExpSubReportLeftColumnLabels
 			components.Dispose()
 		End If
 		MyBase.Dispose(disposing)
+		If disposing Then
+			_headerFont.Dispose()
+			_detailFont.Dispose()
+		End If
 	End Sub
 
 	'Required by the XtraReport Designer

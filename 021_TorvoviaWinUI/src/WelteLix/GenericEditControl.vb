@@ -99,6 +99,7 @@ Public Class GenericEditControl : Inherits GenericBaseUserControl : Implements I
                 Me.GricSurface.LoadControlValues(.GetUISchema(IRGDataObject.PropertyGroupIndex.All))
                 Title = String.Format("{0}: {1}", DataObject.ClassNameAsWords, .UniqueDescription)
                 Me.Id = value
+                Me.IsNew = False
                 bNew = False
             End With
         End If
@@ -343,9 +344,9 @@ Public Class GenericEditControl : Inherits GenericBaseUserControl : Implements I
             Dim sError As String = String.Empty
             Select Case cp.ValidationMethod
                 Case ControlProperties.ValidationMethodIndex.Required
-                    ' Equals is called on the control value, so a Nothing value throws here and is
-                    ' not reported as missing.
-                    If GricSurface.GetControlValue(cp.Control).Equals( _
+                    ' A Nothing control value is reported as missing, as is a value equal to
+                    ' IgnoreValue.
+                    If GricSurface.GetControlValue(cp.Control) Is Nothing OrElse GricSurface.GetControlValue(cp.Control).Equals( _
                            cp.IgnoreValue) Then
                         sError = String.Format("{0} is required", cp.Caption)
                     End If

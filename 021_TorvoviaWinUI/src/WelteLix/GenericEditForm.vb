@@ -188,7 +188,8 @@ Public Class GenericEditForm : Inherits BaseForms.BaseForm
                 Case Interfaces.WelteLix.ControlProperties.ValidationMethodIndex.RequiredField
                     ' A required field fails when its current value equals IgnoreValue. That value
                     ' is the one treated as "empty".
-                    If CType(GricSurface.GetControlValue(prop.Control), Object).Equals(prop.IgnoreValue) Then
+                    Dim ctrlValue As Object = GricSurface.GetControlValue(prop.Control)
+                    If ctrlValue Is Nothing OrElse ctrlValue.Equals(prop.IgnoreValue) Then
                         errMessage = String.Format("{0} is required", prop.Caption)
                     End If
                     ' An empty message clears any error the control showed from an earlier run.
@@ -499,6 +500,7 @@ Public Class GenericEditForm : Inherits BaseForms.BaseForm
         ' Closing is cancelled whenever CanIMoveOn returns False. Cancel, File > Exit, a Save &
         ' Close and the window's close box therefore all pass through the unsaved-changes check.
         e.Cancel = Not CanIMoveOn()
+        If Not e.Cancel Then MyBase.OnClosing(e)
 
     End Sub
 
@@ -847,7 +849,7 @@ Public Class GenericEditForm : Inherits BaseForms.BaseForm
     End Sub
     Private Sub GenericEditForm_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
-            If GricSurface IsNot Nothing Then
+            If Not e.Cancel AndAlso GricSurface IsNot Nothing Then
                 GricSurface.Close()
                 GricSurface = Nothing
             End If

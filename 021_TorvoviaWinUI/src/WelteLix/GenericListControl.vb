@@ -718,13 +718,13 @@ Public Class GenericListControl
                     ' Uses display text, so formatted numbers keep their group separators. For
                     ' example, 1234 shown as "1,234" contains a comma and is quoted.
                     szField = view.GetRowCellDisplayText(view.GetVisibleRowHandle(intRow), col)
-                    ' A field with a comma is wrapped in quotes, unless it already starts and ends
-                    ' with a quote.
-                    If szField.IndexOf(",") > -1 Then
-                        If szField.StartsWith("""") And szField.EndsWith("""") Then
+                    ' A field with a comma, quote or line break is wrapped in quotes with its quotes
+                    ' doubled, unless it is already wrapped in quotes with none inside.
+                    If szField.IndexOf(",") > -1 OrElse szField.IndexOf("""") > -1 OrElse szField.IndexOf(vbCr) > -1 OrElse szField.IndexOf(vbLf) > -1 Then
+                        If szField.StartsWith("""") And szField.EndsWith("""") AndAlso szField.Length > 1 AndAlso szField.IndexOf("""", 1) = szField.Length - 1 Then
                             szRowData = szRowData & szField
                         Else
-                            szRowData = szRowData & """" & szField & """"
+                            szRowData = szRowData & """" & szField.Replace("""", """""") & """"
                         End If
                     Else
                         szRowData = szRowData & szField
@@ -1134,7 +1134,8 @@ Public Class GenericListControl
             .MoveFirst()
             Dim RowCount = gv.RowCount
             For result = 1 To RowCount
-                If .GetDataRow(.FocusedRowHandle)(0).Equals(Value) Then Exit For
+                Dim datRow = .GetDataRow(.FocusedRowHandle)
+                If datRow IsNot Nothing AndAlso datRow(0).Equals(Value) Then Exit For
                 .MoveNext()
             Next
             .EndUpdate()
@@ -1177,7 +1178,7 @@ Public Class GenericListControl
         ButtonEnableStatesRefresh()
         ' AcceptChanges makes the delete final, so the row no longer shows in GetChanges and
         ' SaveGrid will not try to save it.
-        datTable.AcceptChanges()
+        rows(0).AcceptChanges()
 
         RaiseEvent RowDeleted()
     End Sub
@@ -1510,8 +1511,7 @@ Public Class GenericListControl
         If Not Me.Initialised Then Exit Sub
         Try
             ' Dispatch is by the item's Text, so renaming a menu caption in the designer silently
-            ' stops that item from doing anything. Exceptions here are swallowed without a
-            ' message.
+            ' stops that item from doing anything. Exceptions here are shown in a message.
             Select Case CType(sender, ToolStripItem).Text
                 Case "&Add"
                     Me.RecordNew()
@@ -1528,6 +1528,7 @@ Public Class GenericListControl
                     Me.DevGridExport()
             End Select
         Catch exp As Exception
+            ShowErrMsg(exp.ToString)
         End Try
     End Sub
 
@@ -1964,6 +1965,7 @@ Public Class GenericListControl
                             id = Me.BslGridView().GetDataRow(rowHandle).Item(0)
                             If DataObjectIsProtected(datObject, id, errMsg) Then
                                 MessageBoxHelper.MessageBoxShowWarn("Unable to delete a protected record.", "")
+                                Continue For
                             End If
 
                             Dim iar = .DeleteRecord(id, True, True)
@@ -1974,6 +1976,8 @@ Public Class GenericListControl
                         Next
                     End With
                     objObjectEvents.CacheObjectTypeCommit()
+                Else
+                    objObjectEvents.CacheDrop()
                 End If
                 Exit Sub
             End If ' - not single select
@@ -1982,6 +1986,7 @@ Public Class GenericListControl
             id = dataRow(0)
             If DataObjectIsProtected(datObject, id, errMsg) Then
                 MessageBoxHelper.MessageBoxShowWarn("Unable to delete a protected record.", "")
+                objObjectEvents.CacheDrop()
                 Exit Sub
             End If
 
@@ -2135,7 +2140,7 @@ Public Class GenericListControl
                     viewgrid = GetViewByTableName(tableName)
                     If viewgrid Is Nothing Then Exit Sub
                     row = FindRowById(viewgrid, id)
-                    If row > -1 Then viewgrid.MakeRowVisible(row)
+                    If row > 0 AndAlso row <= viewgrid.RowCount Then viewgrid.MakeRowVisible(viewgrid.FocusedRowHandle)
 
                 Case IObjectEvents.zalbeRexAction.objRemove
                     Dim view As GridView = OTD.View

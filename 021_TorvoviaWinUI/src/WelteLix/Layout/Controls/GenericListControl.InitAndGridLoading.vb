@@ -258,9 +258,13 @@ Partial Class GenericListControl
 
         Dim dlgSave As New SaveFileDialog
         Dim CurDir As String = IO.Path.GetDirectoryName(Application.ExecutablePath.ToString)
-        ' The path is upper-cased first so any casing of "bin" matches, and every occurrence is
-        ' replaced, e.g. C:\App\bin\Debug becomes C:\APP\Data\DEBUG.
-        CurDir = UCase(CurDir).Replace("BIN", "Data")
+        ' The nearest folder named "bin" in any casing is found and its sibling "Data" folder is
+        ' suggested, e.g. C:\App\bin\Debug becomes C:\App\Data.
+        Dim BinDir As IO.DirectoryInfo = New IO.DirectoryInfo(CurDir)
+        Do While BinDir IsNot Nothing AndAlso Not String.Equals(BinDir.Name, "bin", StringComparison.OrdinalIgnoreCase)
+            BinDir = BinDir.Parent
+        Loop
+        If BinDir IsNot Nothing AndAlso BinDir.Parent IsNot Nothing Then CurDir = IO.Path.Combine(BinDir.Parent.FullName, "Data")
 
         Try
             With dlgSave
@@ -327,15 +331,11 @@ Partial Class GenericListControl
                         szData = szData & ","
                     End If
                     szText = view.GetRowCellDisplayText(view.GetVisibleRowHandle(lrow), column)
-                    ' A value containing a comma is wrapped in double quotes so it stays one
-                    ' field, e.g. 1,234.50 becomes "1,234.50"; a value already starting and ending
-                    ' with a quote is written as it is.
-                    If szText.IndexOf(",") > -1 Then
-                        If szText.StartsWith("""") And szText.EndsWith("""") Then
-                            szData &= szText
-                        Else
-                            szData &= """" & szText & """"
-                        End If
+                    ' A value containing a comma, a double quote or a line break is wrapped in
+                    ' double quotes so it stays one field, e.g. 1,234.50 becomes "1,234.50"; inner
+                    ' quotes are doubled.
+                    If szText.IndexOfAny(New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}) > -1 Then
+                        szData &= """" & szText.Replace("""", """""") & """"
                     Else
                         szData &= szText
                     End If
@@ -604,9 +604,8 @@ Partial Class GenericListControl
         ' The value is the format, optionally followed by a function after a bar, e.g. "N2|Sum"
         ' gives #,##0.00 and a sum summary.
         Dim strArr() As String = Split(datColumn.ExtendedProperties("NumericDisplayData").ToString, "|")
-        ' The grid column is looked up by the data column's Caption, so the caption must equal the
-        ' field name.
-        Dim c As GridColumn = gv.Columns(datColumn.Caption)
+        ' The grid column is looked up by the data column's name, which is its field name.
+        Dim c As GridColumn = gv.Columns(datColumn.ColumnName)
 
         ' Only N0, N2 and N3 change the format; any other code leaves the column as it is.
         Select Case strArr(0)
@@ -712,6 +711,8 @@ Partial Class GenericListControl
                 RemoveHandler uaMenuItem.Click, AddressOf UIActionMenu_Click
                 BslContextMenuStrip.Items.Remove(uaMenuItem)
             Next
+            BslContextMenuStrip.Items.RemoveByKey("MnuActionsSeparator")
+            UiActionToolStripMenuItems = Nothing
         End If
     End Sub
 

@@ -80,7 +80,7 @@ Namespace WelteLix.Layout.Controls
                 End Select
             Else
                 ' Single-select mode enables Change and Remove together from the same condition.
-                Dim Flag As Boolean = (BslGridView.SelectedRowsCount = 1) Or (BslGridView.FocusedRowHandle <> -999999)
+                Dim Flag As Boolean = (BslGridView.SelectedRowsCount = 1) Or (BslGridView.FocusedRowHandle <> DevExpress.XtraGrid.GridControl.InvalidRowHandle)
                 Me.BtnChange.Enabled = Flag
                 Me.ChangeToolStripMenuItem.Enabled = Flag
                 Me.BtnRemove.Enabled = Flag
@@ -265,6 +265,10 @@ Namespace WelteLix.Layout.Controls
             End If
             RemoveHandler printableComponentLink.CreateReportHeaderArea, AddressOf PrintableGridComponentLink_CreateReportHeaderArea
             RemoveHandler printableComponentLink.CreateReportFooterArea, AddressOf PrintableGridComponentLink_CreateReportFooterArea
+            If Not previewFirst Then
+                printableComponentLink.Dispose()
+                printingSystem.Dispose()
+            End If
         End Sub
 
         Private Sub PrintableGridComponentLink_CreateReportHeaderArea(ByVal sender As Object, ByVal e As DevExpress.XtraPrinting.CreateAreaEventArgs)
@@ -440,6 +444,7 @@ Namespace WelteLix.Layout.Controls
                         DevGridExport()
                 End Select
             Catch ex As Exception
+                ShowErrMsg(ex.ToString)
             End Try
         End Sub
 

@@ -359,6 +359,8 @@ Partial Public Class GenericListControl
                             If DataObjectIsProtected(listDataObject, recordId, strErrMessage) Then
                                 MessageBoxHelper.MessageBoxShowWarn("Unable to delete a protected record.", "")
                                 Continue For
+                            ElseIf strErrMessage.Length > 0 Then
+                                Throw New Exception(strErrMessage)
                             End If
 
                             Dim Ret As IMethodResult = .DeleteRecord(recordId, True, True)
@@ -371,6 +373,8 @@ Partial Public Class GenericListControl
                     ' The multi-select path commits here and exits, so the CacheCommit at the end
                     ' is never reached from this branch.
                     objObjectEvents.CacheObjectTypeCommit()
+                Else
+                    objObjectEvents.CacheDrop()
                 End If
 
                 Exit Sub
@@ -383,6 +387,7 @@ Partial Public Class GenericListControl
 
                 If DataObjectIsProtected(listDataObject, recordId, strErrMessage) Then
                     MessageBoxHelper.MessageBoxShowWarn("Unable to delete a protected record.", "")
+                    objObjectEvents.CacheDrop()
                     Exit Sub
                 End If
 

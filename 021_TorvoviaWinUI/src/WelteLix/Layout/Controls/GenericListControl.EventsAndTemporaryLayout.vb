@@ -214,11 +214,14 @@ Namespace WelteLix.Layout.Controls
                ' raise the filter, position and sorting events that would otherwise save over the
                ' stream being read.
                Me.GridLoading = True
-               Me.BslGridView.RestoreLayoutFromStream(Me.TemporaryGridLayout)
-               ' Rewind again after reading so the same saved layout can be restored any number of
-               ' times.
-               Me.TemporaryGridLayout.Seek(0L, IO.SeekOrigin.Begin)
-               Me.GridLoading = False
+               Try
+                  Me.BslGridView.RestoreLayoutFromStream(Me.TemporaryGridLayout)
+                  ' Rewind again after reading so the same saved layout can be restored any number of
+                  ' times.
+                  Me.TemporaryGridLayout.Seek(0L, IO.SeekOrigin.Begin)
+               Finally
+                  Me.GridLoading = False
+               End Try
             End If
          Catch ex As Exception
             modCommon.ShowErr(ex)

@@ -633,6 +633,7 @@ Public Class GenericEditForm
         ' Cancelling here keeps the form open when the user picks Cancel or the save fails.
         ' Close() calls from the buttons and the menu all pass through this check.
         e.Cancel = Not CanIMoveOn()
+        MyBase.OnClosing(e)
 
     End Sub
     Private Sub SeasonCropLabResultImportMethodEdit_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
@@ -1020,6 +1021,7 @@ Public Class GenericEditForm
 
     Private Sub GenericEditForm_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Try
+            If e.Cancel Then Return
             Me.RemoveHandlers()
 
         Catch ex As Exception
@@ -1043,7 +1045,7 @@ Public Class GenericEditForm
 
     Private Sub GenericEditForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Try
-            If Not Me.GricSurface Is Nothing Then
+            If Not e.Cancel AndAlso Not Me.GricSurface Is Nothing Then
                 GricSurface.Close()
                 GricSurface = Nothing
             End If

@@ -81,6 +81,7 @@ Namespace WelteLix.Layout
                     Continue For
                 End If
 
+                poProp.WidthRequired = 0
                 If prCaption IsNot Nothing Then
                     leftPartCaptionWidth = prCaption.Width
                     ' The width an entry needs is margin, caption, gap, editor and a 24 right
@@ -121,6 +122,7 @@ Namespace WelteLix.Layout
             ' Now loop through all the filters and locate them correctly on the container control.
             Dim buttonHasBeenPlaced As Integer = 0   ' As soon as a button has been placed the other filters must be in a new row.
             Dim controlsToAnchor As New List(Of Control)
+            locY = 0
 
             ' buttonHasBeenPlaced = 1 means the current row holds a left-column entry whose editor
             ' is prevCtrl. prevCtrl is only non-Nothing while that flag is 1.
@@ -361,7 +363,10 @@ Namespace WelteLix.Layout
             ' The width is measured from a string of "X" as long as the caption, plus 20, and
             ' capped at MaxContainerWidth. Example: a 10-character caption measures "XXXXXXXXXX".
             Dim sampleText As String = New String("X"c, filter.Caption.Length)
-            Dim ctrlWidth As Integer = CInt(ParentContainerControl.CreateGraphics().MeasureString(sampleText, chkEdit.Font).Width + 20)
+            Dim ctrlWidth As Integer
+            Using g As Graphics = ParentContainerControl.CreateGraphics()
+                ctrlWidth = CInt(g.MeasureString(sampleText, chkEdit.Font).Width + 20)
+            End Using
             If ctrlWidth > MaxContainerWidth Then ctrlWidth = MaxContainerWidth
             chkEdit.Width = ctrlWidth
             filter.Control = chkEdit
@@ -597,7 +602,10 @@ Namespace WelteLix.Layout
             If cp.MaxLength > 0 Then
                 pTextEdit.Properties.MaxLength = cp.MaxLength
                 Dim sampleText As String = New String("X"c, cp.MaxLength)
-                Dim ctrlWidth As Integer = CInt(ParentContainerControl.CreateGraphics().MeasureString(sampleText, pTextEdit.Font).Width + 6)
+                Dim ctrlWidth As Integer
+                Using g As Graphics = ParentContainerControl.CreateGraphics()
+                    ctrlWidth = CInt(g.MeasureString(sampleText, pTextEdit.Font).Width + 6)
+                End Using
                 If ctrlWidth > MaxContainerWidth Then ctrlWidth = MaxContainerWidth
                 pTextEdit.Width = ctrlWidth
             End If
@@ -619,7 +627,10 @@ Namespace WelteLix.Layout
             If cp.MaxLength > 0 Then
                 pwdEdt.MaxLength = cp.MaxLength
                 Dim sampleText As String = New String("X"c, cp.MaxLength)
-                Dim ctrlWidth As Integer = CInt(ParentContainerControl.CreateGraphics().MeasureString(sampleText, pwdEdt.Font).Width + 6)
+                Dim ctrlWidth As Integer
+                Using g As Graphics = ParentContainerControl.CreateGraphics()
+                    ctrlWidth = CInt(g.MeasureString(sampleText, pwdEdt.Font).Width + 6)
+                End Using
                 If ctrlWidth > MaxContainerWidth Then ctrlWidth = MaxContainerWidth
                 pwdEdt.Width = ctrlWidth
             End If

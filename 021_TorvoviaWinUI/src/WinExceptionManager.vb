@@ -45,9 +45,9 @@ Public Class WinExceptionManager
             CatchUnhandledErrors = mIsHandled
         End Get
         Set(ByVal Value As Boolean)
-            ' Every True calls StartHandling, and each call attaches another pair of handlers.
+            ' True calls StartHandling only while the handlers are not yet attached.
             If Value = True Then
-                StartHandling()
+                If Not mIsHandled Then StartHandling()
             Else
                 If mIsHandled = True Then
                     StopHandling()
@@ -82,6 +82,7 @@ Public Class WinExceptionManager
         objErrorForm.lblMain.Text = objException.Message
         objErrorForm.txtDetails.Text = ExceptionToString(objException)
         objErrorForm.ShowDialog()
+        objErrorForm.Dispose()
     End Function
 
     '   Handle the System.Windows.Forms.Application.ThreadException event

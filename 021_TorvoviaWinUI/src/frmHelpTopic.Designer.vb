@@ -162,7 +162,7 @@ Partial Class frmHelpTopic
         '
         'frmHelpTopic
         '
-        Me.AcceptButton = Me.btnCancel
+        Me.AcceptButton = Me.btnSave
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(554, 92)
         Me.Controls.Add(Me.BtnTestHelp)

@@ -204,7 +204,7 @@ Partial Public Class riMultiSelectLookupControl
             ' Drop any rows
             GridCtrlMultiSelectLookUp.DataSource = Nothing
 
-            If TypeOf (value) Is DataTable Then
+            If value Is Nothing OrElse TypeOf (value) Is DataTable Then
                 _DataSource = CType(value, DataTable)
             Else
                 Dim nType As String = value.GetType.FullName
@@ -227,6 +227,8 @@ Partial Public Class riMultiSelectLookupControl
                             AddSelectAllRow(value)
                         End If
                         _useAnyItem = addAllRow
+                    Else
+                        _useAnyItem = False
                     End If
 
                     ' Accepting here makes the new tick column values and the Any row part of the
@@ -525,7 +527,7 @@ Partial Public Class riMultiSelectLookupControl
                 Case UCase(Me.ValueMember)
                     col.Visible = False
                     Exit Select
-                Case SelectedColumnName
+                Case UCase(SelectedColumnName)
                     col.OptionsColumn.ReadOnly = False
 
                     col.Fixed = FixedStyle.Left
@@ -534,7 +536,9 @@ Partial Public Class riMultiSelectLookupControl
                     col.OptionsColumn.AllowMove = False
                     col.OptionsColumn.FixedWidth = True
 
-                    GridVwMultiSelectLookUp.FormatConditions(0).Column = col
+                    If GridVwMultiSelectLookUp.FormatConditions.Count > 0 Then
+                        GridVwMultiSelectLookUp.FormatConditions(0).Column = col
+                    End If
 
                 Case Else
                     col.OptionsColumn.ReadOnly = True
@@ -586,7 +590,7 @@ Partial Public Class riMultiSelectLookupControl
         For Each Row As DataRow In DataSource.Rows
             If CBool(Row(SelectedColumnName)) Then
                 If temp <> "" Then
-                    temp &= ","
+                    temp &= SeparatorCharacter
                 End If
 
                 temp &= Row.NzStr(DisplayMember)
@@ -747,6 +751,7 @@ Partial Public Class riMultiSelectLookupControl
             End Try
 
         End If
+        UpdateAnyTicked()
     End Sub
 
 
@@ -756,7 +761,7 @@ Partial Public Class riMultiSelectLookupControl
             Dim focusedRowDataSourceIndex As Integer = GridVwMultiSelectLookUp.GetDataSourceRowIndex(GridVwMultiSelectLookUp.FocusedRowHandle)
 
             ' Space on the Any row clears all other ticks and ticks the Any row.
-            If focusedRowDataSourceIndex = AnyItemRowIndex Then
+            If _useAnyItem AndAlso focusedRowDataSourceIndex = AnyItemRowIndex Then
                 UnselectAll()
                 GridVwMultiSelectLookUp.SetRowCellValue(GridVwMultiSelectLookUp.FocusedRowHandle, SelectedColumnName, True)
 
@@ -838,8 +843,8 @@ Partial Public Class riMultiSelectLookupControl
 
     Private Sub PopupContainerEdit1_QueryResultValue(sender As Object, e As DevExpress.XtraEditors.Controls.QueryResultValueEventArgs) Handles PopupContainerEdit1.QueryResultValue
         'popup is about to close and result value is expected
-        _controlSettingEditValue = True
         e.Value = GetDisplayTextValue()
+        _controlSettingEditValue = Not Object.Equals(PopupContainerEdit1.EditValue, e.Value)
     End Sub
 
     Private Sub PopupContainerEdit1_Popup(sender As Object, e As EventArgs) Handles PopupContainerEdit1.Popup

@@ -97,7 +97,9 @@ Public Class rsBaseGenericUserControlContainer
     Private Sub ControlsReset(ByVal ctrls As Collection)
         ' A VB Collection is 1-based, so indexes run from Count down to 1.
         For inext As Integer = ctrls.Count To 1 Step -1
-            Controls.Remove(ctrls.Item(inext))
+            Dim ctrl As Control = DirectCast(ctrls.Item(inext), Control)
+            Controls.Remove(ctrl)
+            ctrl.Dispose()
         Next
     End Sub
 
@@ -152,7 +154,7 @@ Public Class rsBaseGenericUserControlContainer
     End Sub
 
     Public Sub Close()
-        Finalize()
+        Dispose()
     End Sub
 
     ''' <summary>
@@ -289,11 +291,11 @@ Public Class rsBaseGenericUserControlContainer
                 'what are we saving
                 If TypeOf ctlr Is BaseEdit Then
                     Dim ctrl As BaseEdit = DirectCast(ctlr, BaseEdit)
-                    ' A BaseEdit whose field has no ignore value is never added to the filter. An
-                    ' rsBaseEdit in the same case is added.
-                    If Not (ctrl.EditValue Is Nothing Or ignoreValue Is Nothing) Then
+                    ' A BaseEdit whose field has no ignore value is added to the filter, the same as
+                    ' an rsBaseEdit in that case.
+                    If Not ctrl.EditValue Is Nothing Then
                         'if not blank then add the filter 
-                        If Not ignoreValue.Equals(ctrl.EditValue) Then
+                        If ignoreValue Is Nothing OrElse Not ignoreValue.Equals(ctrl.EditValue) Then
                             'set the filter value
                             .SetProperty(propName, ctrl.EditValue, New Object() {"="})
                             ctrl = Nothing

@@ -54,12 +54,14 @@ Public Class rsDateRangeControl
     <System.ComponentModel.DefaultValue(True)> _
     Public Property ShowDynamicRangeSelection() As Boolean
         Get
-            Return PnlDynamicRange.Visible
+            Return mShowDynamicRangeSelection
         End Get
         Set(ByVal Value As Boolean)
+            mShowDynamicRangeSelection = Value
             PnlDynamicRange.Visible = Value
         End Set
     End Property
+    Private mShowDynamicRangeSelection As Boolean = True
 #End Region
 #Region "Exposed Public properites"
 
@@ -432,15 +434,15 @@ Public ReadOnly Property EnableIsoTimeToggle() As Boolean
         Dim fromDate As DateTime = FromDateTime
         Dim toDate As DateTime = ToDateTime
         If descriptiveName = "" Then descriptiveName = fieldName
-        ' Each end is added only when it differs from EmptyDateValue. One end alone gives an
-        ' open-ended filter, and two empty ends add nothing.
-        If fromDate <> Constants.EmptyDateValue Then
+        ' Each end is added only when it differs from EmptyDateValue and NullDate. One end alone
+        ' gives an open-ended filter, and two empty ends add nothing.
+        If fromDate <> Constants.EmptyDateValue AndAlso fromDate <> NullDate Then
             Dim desc As String = DateTimeDescription(fromDate, FromTimeChecked)
             ' Both bounds are inclusive. An unchecked To time already reads through EndOfDay, so
             ' the last day is covered.
             args.SetFilter(tableName, fieldName, DbType.DateTime, fromDate, ">=", descriptiveName & " >= " & desc, FilterArguments.CreateFromParameterName(fieldName))
         End If
-        If toDate <> Constants.EmptyDateValue Then
+        If toDate <> Constants.EmptyDateValue AndAlso toDate <> NullDate Then
             Dim desc As String = DateTimeDescription(toDate, ToTimeChecked)
             args.SetFilter(tableName, fieldName, DbType.DateTime, toDate, "<=", descriptiveName & " <= " & desc, FilterArguments.CreateToParameterName(fieldName))
         End If
@@ -482,6 +484,7 @@ Public ReadOnly Property EnableIsoTimeToggle() As Boolean
     Public Function GetCriteria() As String
         ' With the default "d" format, a range within one day formats both ends alike and yields a
         ' single date.
+        If Not HasValues() Then Return String.Empty
         If FromDateTime.ToString(CriteriaFormatString) = ToDateTime.ToString(CriteriaFormatString) Then
             Return FromDateTime.ToString(CriteriaFormatString)
         Else
@@ -779,14 +782,13 @@ Public ReadOnly Property EnableIsoTimeToggle() As Boolean
         If params.Count > 0 Then
             DynamicRangeSelectedValue = params(0).DynamicParameterTypeID
         End If
-        ' From and To are matched on parameter name only, so a parameter for this field under any
-        ' table is taken. Explicit values are applied after the dynamic id and overwrite its
-        ' dates.
-        Dim fromParams = args.FilterParameters.Where(Function(_params) _params.ParameterName = BaseFilterArguments.CreateFromParameterName(fieldName))
+        ' From and To are matched on this table and parameter name. Explicit values are applied
+        ' after the dynamic id and overwrite its dates.
+        Dim fromParams = args.FilterParameters.Where(Function(_params) _params.TableName = tableName AndAlso _params.ParameterName = BaseFilterArguments.CreateFromParameterName(fieldName))
         If fromParams.Count > 0 Then
             FromValue = fromParams(0).FieldValue
         End If
-        Dim toParams = args.FilterParameters.Where(Function(_params) _params.ParameterName = BaseFilterArguments.CreateToParameterName(fieldName))
+        Dim toParams = args.FilterParameters.Where(Function(_params) _params.TableName = tableName AndAlso _params.ParameterName = BaseFilterArguments.CreateToParameterName(fieldName))
         If toParams.Count > 0 Then
             ToValue = toParams(0).FieldValue
         End If

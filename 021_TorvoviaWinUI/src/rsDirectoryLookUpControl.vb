@@ -157,7 +157,7 @@ Imports System.ComponentModel
         ' longer exists.
         If Len(Dir) = 0 Or Not IO.Directory.Exists(Dir) Then
             'No Dir or Dir no longer exists
-            BrowseDialog.SelectedPath = Application.ExecutablePath()
+            BrowseDialog.SelectedPath = Application.StartupPath
         Else
             BrowseDialog.SelectedPath = Dir
         End If

@@ -219,6 +219,7 @@ Public Class rsFileLookUpControl
         Else
             oFileDialog = New SaveFileDialog()
         End If
+        Try
         With oFileDialog
             .Title = DialogTitle  ' Title of dialog --  set this too, if desired
 
@@ -240,7 +241,7 @@ Public Class rsFileLookUpControl
                 If Me.InitialDirectory.Length > 0 Then
                     .InitialDirectory = Me.InitialDirectory
                 Else
-                    .InitialDirectory = Application.ExecutablePath ' directory to show when dialog first opens -- set to your default directory
+                    .InitialDirectory = Application.StartupPath ' directory to show when dialog first opens -- set to your default directory
                 End If
             Else
                 .FileName = oTitle
@@ -253,6 +254,9 @@ Public Class rsFileLookUpControl
                 Me.EditValue = .FileName
             End If
         End With
+        Finally
+            oFileDialog.Dispose()
+        End Try
     End Sub
 
     Private Sub SimpleButtonFilePathLookUp_Click(sender As Object, e As EventArgs) Handles SimpleButtonFilePathLookUp.Click
@@ -278,18 +282,20 @@ Public Class rsFileLookUpControl
         Try
             ' A Nothing EditValue throws here, and the error is reported through MessageBoxShowErr
             ' rather than raised to the caller.
-            If IO.Directory.Exists(EditValue.ToString) = False Then
+            Dim sFolder As String = EditValue.ToString
+            If Not IO.Directory.Exists(sFolder) Then sFolder = IO.Path.GetDirectoryName(sFolder)
+            If IO.Directory.Exists(sFolder) = False Then
                 Dim obutton_response As DialogResult
                 obutton_response = MessageBoxShow("Import Folder does not exist. Do you want to create it.?", "Explore Import Folder", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                 If (obutton_response = DialogResult.Yes) Then
-                    IO.Directory.CreateDirectory(EditValue.ToString)
+                    IO.Directory.CreateDirectory(sFolder)
                 End If
             End If
 
             ' Runs whether or not the folder exists or was just created. Embedded double quotes
             ' are stripped and the whole path is wrapped in quotes, so a path with spaces reaches
             ' explorer as one argument.
-            Process.Start("explorer.exe", """" & EditValue.ToString.Replace("""", "") & """")
+            Process.Start("explorer.exe", """" & sFolder.Replace("""", "") & """")
         Catch ex As Exception
             MessageBoxShowErr(Me.GetType().Name & "." & System.Reflection.MethodInfo.GetCurrentMethod.Name, ex)
         End Try

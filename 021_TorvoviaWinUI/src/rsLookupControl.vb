@@ -404,7 +404,10 @@ Public Class rsLookupControl
             End If
 
             mQueryInProgress = True
-            If mBusinessObject.OpenRecord(Value).Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Ok Then
+            Try
+            If mBusinessObject Is Nothing Then
+                DescriptionString = FindName(TableName, DisplayMember, ValueMember, value)
+            ElseIf mBusinessObject.OpenRecord(Value).Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Ok Then
                 If UseUniqueDescriptionAsDisplayText Then
                     DescriptionString = mBusinessObject.UniqueDescription
                 Else
@@ -420,7 +423,9 @@ Public Class rsLookupControl
             End If
 
             DisplayText = DescriptionString
-            mQueryInProgress = False
+            Finally
+                mQueryInProgress = False
+            End Try
             RaiseEvent Changed(Me, value)
 
         End Set
@@ -863,12 +868,12 @@ Public Class rsLookupControl
             dr = dt.Rows(0)
 
             If Len(FieldName2) > 0 Then
-                ReturnValue2 = CStr(dr(Torvovia.Core.Data.GetFieldName(FieldName2)))
+                ReturnValue2 = Convert.ToString(dr(Torvovia.Core.Data.GetFieldName(FieldName2)))
             End If
 
-            Return CStr(dr(Torvovia.Core.Data.GetFieldName(textFieldName)))
+            Return Convert.ToString(dr(Torvovia.Core.Data.GetFieldName(textFieldName)))
         Catch ex As Exception
-            Return ""
+            Throw
         End Try
 
     End Function

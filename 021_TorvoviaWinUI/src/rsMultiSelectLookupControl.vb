@@ -224,9 +224,9 @@ Public Class rsMultiSelectLookupControl
     <DefaultValue("< Any >")>
     Public Property AnyItemDescription As String = "< Any >"
 
-    <DefaultValue(False)>
+    <DefaultValue(True)>
     Public Property ShowColumnHeaders As Boolean = True
-    <DefaultValue(False)>
+    <DefaultValue(True)>
     Public Property ShowAutoFilterRow As Boolean = True
 
     <Browsable(False),
@@ -591,6 +591,7 @@ Public Class rsMultiSelectLookupControl
                 End If
             End If
 
+            If list.Count = 0 Then Exit Sub
             Dim obj As Object = Activator.CreateInstance(list(0).GetType())
             prop = obj.GetType.GetProperty(Me.DisplayMember)
             Select Case (prop.PropertyType.Name)
@@ -690,7 +691,7 @@ Public Class rsMultiSelectLookupControl
             If _addAnyItem AndAlso dsIndex = Me.AnyItemRowIndex Then
                 For i As Int32 = 0 To Me.GridView1.DataRowCount
                     If i = e.RowHandle Then Continue For
-                    Me.ToggleSelectionByRowHandle(dsIndex, False)
+                    Me.ToggleSelectionByVisibleRowHandle(i, False)
                 Next
             End If
 
@@ -790,7 +791,7 @@ Public Class rsMultiSelectLookupControl
                     If String.IsNullOrWhiteSpace(str) Then Continue For
                     ' Search item by DisplayValue
                     Dim result As List(Of Object) = Me.SearchItemsByDisplayMember(str.Trim)
-                    If result IsNot Nothing Then
+                    If result IsNot Nothing AndAlso result.Count > 0 Then
                         For Each item As Object In result
                             Me.ToggleSelectionByKeyValue(item)
                         Next

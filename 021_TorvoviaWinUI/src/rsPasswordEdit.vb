@@ -34,8 +34,8 @@ Public Class RsPasswordEdit : Inherits rsBaseEdit
       End Get
       Set(ByVal value As Char)
          _PasswordCharacter = value
-         ' Only PasswordChar changes here. The designer's UseSystemPasswordChar setting stays as
-         ' it is.
+         ' System password masking is turned off so the chosen character is shown.
+         TxEditPassword.Properties.UseSystemPasswordChar = False
          TxEditPassword.Properties.PasswordChar = value
       End Set
    End Property

@@ -39,10 +39,11 @@ Public Class rsSqlCatalogListControl
             ' Empty when nothing is selected or Init has not been called yet.
             If EditValue Is Nothing Or _SysArgs Is Nothing Then Return String.Empty
             ' The chosen database is swapped into the default connection string. For example, a
-            ' default database of Main with Archive selected gives the same string with Main
-            ' replaced by Archive.
-            Dim CurrentCatalog = New System.Data.SqlClient.SqlConnection(_SysArgs.CoreApp.DefaultConnectionString).Database
-            Return _SysArgs.CoreApp.DefaultConnectionString.Replace(CurrentCatalog, EditValue.ToString)
+            ' default database of Main with Archive selected gives the same connection settings with
+            ' the database set to Archive.
+            Dim CatalogBuilder = New System.Data.SqlClient.SqlConnectionStringBuilder(_SysArgs.CoreApp.DefaultConnectionString)
+            CatalogBuilder.InitialCatalog = EditValue.ToString
+            Return CatalogBuilder.ConnectionString
         End Get
     End Property
 

@@ -40,10 +40,14 @@ Public Class AppLogEdit
         End Try
     End Sub
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     Private Sub AppLogEdit_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             ' Icon loading errors are ignored, and the form keeps its default icon.
-            Me.Icon = System.Drawing.Icon.FromHandle(CType(ObjectImageManager.LoadObjectImage(GetType(AppLog).Name), Bitmap).GetHicon)
+            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(AppLog).Name), Bitmap).GetHicon
+            Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+            DestroyIcon(hIcon)
         Catch
         End Try
     End Sub

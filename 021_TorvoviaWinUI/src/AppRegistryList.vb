@@ -101,10 +101,14 @@ Public Class AppRegistryList
         Me.Close()
     End Sub
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     Private Sub AppRegistryList_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             'SET THE ICON
-            Me.Icon = System.Drawing.Icon.FromHandle(DirectCast(ObjectImageManager.LoadObjectImage(GetType(Core.AppRegistry).Name), Bitmap).GetHicon)
+            Dim hIcon As IntPtr = DirectCast(ObjectImageManager.LoadObjectImage(GetType(Core.AppRegistry).Name), Bitmap).GetHicon
+            Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+            DestroyIcon(hIcon)
         Catch
             'INGNORE IMAGE LOAD ERRORS
         End Try

@@ -46,10 +46,14 @@ Public Class AppUserGroupEdit
         End Try
     End Sub
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     Private Sub AppUserGroupEdit_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             ' If the object image cannot be loaded, the designer icon stays.
-            Me.Icon = Icon.FromHandle(CType(ObjectImageManager.LoadObjectImage(GetType(AppUserGroup).Name), Bitmap).GetHicon)
+            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(AppUserGroup).Name), Bitmap).GetHicon
+            Me.Icon = CType(Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+            DestroyIcon(hIcon)
         Catch
             ' do not display icon.
         End Try

@@ -79,10 +79,14 @@ Public Class AppUserGroupToObjectSecurityGroupList
         Me.Close()
     End Sub
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     Private Sub AppUserGroupToObjectSecurityGroupList_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             ' Any failure to load the icon is ignored, and the form keeps its default icon.
-            Me.Icon = System.Drawing.Icon.FromHandle(CType(ObjectImageManager.LoadObjectImage(GetType(Core.AppUserGroupToObjectSecurityGroup).Name), System.Drawing.Bitmap).GetHicon)
+            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(Core.AppUserGroupToObjectSecurityGroup).Name), System.Drawing.Bitmap).GetHicon
+            Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+            DestroyIcon(hIcon)
         Catch
         End Try
     End Sub

@@ -63,11 +63,15 @@ Public Class AppUserList : Inherits Torvovia.WinUI.BaseForms.BaseListForm
         Me.Close()
     End Sub
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     Private Sub AppUserList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             ' Any failure to load or convert the image is ignored and the form keeps its default
             ' icon.
-            Me.Icon = Drawing.Icon.FromHandle(DirectCast(ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.AppUser).Name), System.Drawing.Bitmap).GetHicon)
+            Dim hIcon As IntPtr = DirectCast(ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.AppUser).Name), System.Drawing.Bitmap).GetHicon
+            Me.Icon = CType(Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+            DestroyIcon(hIcon)
         Catch
         End Try
     End Sub

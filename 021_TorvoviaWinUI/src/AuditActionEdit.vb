@@ -46,10 +46,14 @@ Partial Public Class AuditActionEdit
         End Try
     End Sub
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     Private Sub AuditActionEdit_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             ' A missing or unreadable image leaves the default icon, because the error is ignored.
-            Me.Icon = Drawing.Icon.FromHandle(DirectCast(ObjectImageManager.LoadObjectImage(GetType(Core.AuditAction).Name), Drawing.Bitmap).GetHicon)
+            Dim hIcon As IntPtr = DirectCast(ObjectImageManager.LoadObjectImage(GetType(Core.AuditAction).Name), Drawing.Bitmap).GetHicon
+            Me.Icon = CType(Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+            DestroyIcon(hIcon)
         Catch
         End Try
     End Sub

@@ -125,6 +125,8 @@ Public Class AuditActionList
 
     End Sub
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     ''' <summary>
     ''' Put the Audit Action icon on the form.
     ''' </summary>
@@ -132,7 +134,9 @@ Public Class AuditActionList
         Try
             ' The icon is looked up by the type name of Core.AuditAction. If no image is found or
             ' the cast fails, the designer icon stays.
-            Me.Icon = Icon.FromHandle(CType(ObjectImageManager.LoadObjectImage(GetType(Core.AuditAction).Name), Bitmap).GetHicon)
+            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(Core.AuditAction).Name), Bitmap).GetHicon
+            Me.Icon = CType(Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+            DestroyIcon(hIcon)
         Catch
             '  Ignore any errors here but just means the correct icon is not displayed
         End Try

@@ -66,6 +66,8 @@ Public Class ComputerRegistryEdit
         End Try
     End Sub
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     ''' <summary>
     ''' Form Loaded
     ''' </summary>
@@ -76,7 +78,9 @@ Public Class ComputerRegistryEdit
         Try
             ' If the icon cannot be loaded, the error is swallowed and the form keeps its default
             ' icon.
-            Me.Icon = System.Drawing.Icon.FromHandle(CType(ObjectImageManager.LoadObjectImage(GetType(ComputerRegistry).Name), Bitmap).GetHicon)
+            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(ComputerRegistry).Name), Bitmap).GetHicon
+            Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+            DestroyIcon(hIcon)
         Catch ex As System.Exception
         End Try
     End Sub

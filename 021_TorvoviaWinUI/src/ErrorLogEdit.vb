@@ -57,12 +57,16 @@ Partial Public Class ErrorLogEdit
 
 	End Sub
 
+	Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
 	Private Sub ErrorLogEdit_Load(sender As Object, e As EventArgs) _
 		Handles Me.Load
 
 		Try
 			' Any failure loading the icon is ignored and the default icon stays.
-			Me.Icon = System.Drawing.Icon.FromHandle(CType(ObjectImageManager.LoadObjectImage(GetType(ErrorLog).Name), System.Drawing.Bitmap).GetHicon())
+			Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(ErrorLog).Name), System.Drawing.Bitmap).GetHicon
+			Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+			DestroyIcon(hIcon)
 		Catch
 		End Try
 

@@ -60,10 +60,14 @@ Public Class InstallRequirementEdit
 
 #Region "Form Load / Close"
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     Private Sub InstallRequirementEdit_Load(sender As Object, e As System.EventArgs) Handles Me.Load
         Try
             ' Failure to load the image is ignored and the form keeps its default icon.
-            Me.Icon = System.Drawing.Icon.FromHandle(CType(ObjectImageManager.LoadObjectImage(GetType(InstallRequirement).Name), Bitmap).GetHicon)
+            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(InstallRequirement).Name), Bitmap).GetHicon
+            Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+            DestroyIcon(hIcon)
         Catch ex As Exception
         End Try
     End Sub 'Form

@@ -64,11 +64,15 @@ Public Class LayoutRegistryEdit
 
     End Sub
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     Private Sub LayoutRegistryEdit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         '  Change the icon to the same icon displayed in the navigation menu
         Try
             ' If no image is found, the default icon stays and the error is ignored.
-            Icon = Drawing.Icon.FromHandle(DirectCast(ObjectImageManager.LoadObjectImage(GetType(LayoutRegistry).Name), Bitmap).GetHicon)
+            Dim hIcon As IntPtr = DirectCast(ObjectImageManager.LoadObjectImage(GetType(LayoutRegistry).Name), Bitmap).GetHicon
+            Icon = CType(Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+            DestroyIcon(hIcon)
         Catch
         End Try
     End Sub

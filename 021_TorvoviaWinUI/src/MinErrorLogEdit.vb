@@ -255,10 +255,14 @@ Public Class MinErrorLogEdit
         End Try
     End Sub
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     Private Sub ErrorLogEdit_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             ' Any failure loading the icon is ignored and the form keeps its default icon.
-            Icon = System.Drawing.Icon.FromHandle(CType(ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.ErrorLog).Name), Bitmap).GetHicon())
+            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.ErrorLog).Name), Bitmap).GetHicon
+            Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+            DestroyIcon(hIcon)
         Catch
         End Try
     End Sub

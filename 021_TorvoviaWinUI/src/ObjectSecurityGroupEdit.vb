@@ -73,6 +73,8 @@ Public Class ObjectSecurityGroupEdit
         End Try
     End Sub
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     ''' <summary>
     '''     Handles the Load event of the ObjectSecurityGroupEdit control.
     ''' </summary>
@@ -82,7 +84,9 @@ Public Class ObjectSecurityGroupEdit
         Handles MyBase.Load
         Try
             ' Any failure loading the icon is ignored, and the form keeps its default icon.
-            Me.Icon = System.Drawing.Icon.FromHandle(CType(ObjectImageManager.LoadObjectImage(GetType(ObjectSecurityGroup).Name), System.Drawing.Bitmap).GetHicon)
+            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(ObjectSecurityGroup).Name), System.Drawing.Bitmap).GetHicon
+            Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+            DestroyIcon(hIcon)
         Catch
         End Try
     End Sub

@@ -822,10 +822,14 @@ Public Class ReportCriteriaControlFilterArgumentEdit
 
 #End Region
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     Private Sub ReportCriteriaControlFilterArgumentEdit_Load(sender As Object, e As System.EventArgs) Handles Me.Load
         Try
             ' If the image cannot be loaded, the form keeps its default icon.
-            Me.Icon = System.Drawing.Icon.FromHandle(CType(ObjectImageManager.LoadObjectImage(GetType(ReportCriteriaControlFilterArgument).Name), Bitmap).GetHicon())
+            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(ReportCriteriaControlFilterArgument).Name), Bitmap).GetHicon
+            Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+            DestroyIcon(hIcon)
         Catch
         End Try
     End Sub

@@ -46,11 +46,15 @@ Public Class StatisticCanvasLayoutEdit
         End Try
     End Sub
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
     Private Sub StatisticCanvasLayoutEdit_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             ' A missing or unreadable object image only leaves the default icon, so the failure is
             ' ignored.
-            Me.Icon = Icon.FromHandle(CType(ObjectImageManager.LoadObjectImage(GetType(StatisticCanvasLayout).Name), Bitmap).GetHicon)
+            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(StatisticCanvasLayout).Name), Bitmap).GetHicon
+            Me.Icon = CType(Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+            DestroyIcon(hIcon)
         Catch
         End Try
     End Sub

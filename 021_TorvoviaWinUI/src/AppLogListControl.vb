@@ -380,6 +380,7 @@ Public Class AppLogListControl
         e.Valid = True
       End If
     Catch ex As Exception
+      e.Valid = False
       mSysArgs.ShowErr(DirectCast(Me, Object), ex)
     End Try
   End Sub
@@ -420,6 +421,7 @@ Public Class AppLogListControl
           End Select
           methodResult = BusinessObject.OpenDataRow(row)
           If methodResult.Result <> IMethodResult.MethodResultStatus.OK Then
+            objObjectEvents.CacheDrop()
             mSysArgs.ShowErr(DirectCast(Me, Object), methodResult)
             Return False
           End If
@@ -489,12 +491,12 @@ Public Class AppLogListControl
               UIHelper.DevExpressGrid.HideGridColumn(GridView, colName)
             Next
 
-            ' In editable mode every visible column is still made read-only.
+            ' In editable mode every visible column is made editable.
             If GridEditable Then
               For Each gridCol As GridColumn In .Columns
                 If gridCol.Visible Then
                   Dim colName As String = gridCol.FieldName
-                  gridCol.OptionsColumn.AllowEdit = False
+                  gridCol.OptionsColumn.AllowEdit = True
                 End If
                 gridCol = Nothing
               Next

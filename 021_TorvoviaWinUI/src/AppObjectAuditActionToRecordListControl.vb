@@ -402,6 +402,7 @@ Public Class AppObjectAuditActionToRecordListControl
             End If
 
         Catch ex As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
         End Try
 
@@ -445,6 +446,7 @@ Public Class AppObjectAuditActionToRecordListControl
                             Res = BusinessObject.OpenDataRow(row)
 
                             If Res.Result <> IMethodResult.MethodResultStatus.Success Then
+                                objObjectEvents.CacheDrop()
                                 mSysArgs.ShowErr(Me, Res)
                                 Return False
                             End If
@@ -516,7 +518,7 @@ Public Class AppObjectAuditActionToRecordListControl
                             ' filtered.
                             .Columns("Audit Action").Visible = (AuditActionId = 0)
                             .Columns("Concur Time Stamp").Visible = False
-                            ' In editable mode, every visible column is made read-only.
+                            ' In editable mode, every visible column is made editable.
                             If GridEditable Then
                                 Dim GridCol As DevExpress.XtraGrid.Columns.GridColumn
                                 Dim GridFieldName As String
@@ -524,7 +526,7 @@ Public Class AppObjectAuditActionToRecordListControl
                                     ' getting column layout fieldname here as gridcol.FieldName could be the "displayname" if gridlayout is custom
                                     If GridCol.Visible Then
                                         GridFieldName = GridCol.FieldName
-                                        GridCol.OptionsColumn.AllowEdit = False
+                                        GridCol.OptionsColumn.AllowEdit = True
                                     End If
                                     GridCol = Nothing
                                 Next

@@ -327,7 +327,8 @@ Public Class AppRegistryListControl
                 e.Valid = True
             End If
         Catch ex As Exception
-            ' If an exception is thrown, e.Valid is left as the caller set it.
+            ' If an exception is thrown, the row is marked as not valid.
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
         End Try
     End Sub
@@ -358,6 +359,7 @@ Public Class AppRegistryListControl
                         Case System.Data.DataRowState.Added, System.Data.DataRowState.Modified
                             rowSaveResult = BusinessObject.OpenDataRow(tmpRow)
                             If rowSaveResult.Result <> IMethodResult.MethodResultStatus.Successful Then
+                                objObjectEvents.CacheDrop()
                                 mSysArgs.ShowErr(Me, rowSaveResult)
                                 Return False
                             End If

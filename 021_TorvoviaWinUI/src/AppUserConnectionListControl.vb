@@ -393,6 +393,7 @@ Public Class AppUserConnectionListControl
             End If
 
         Catch ex As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
         End Try
     End Sub
@@ -432,6 +433,7 @@ Public Class AppUserConnectionListControl
                         Case DataRowState.Added, DataRowState.Modified
                             m = BusinessObject.OpenDataRow(row)
                             If m.Result <> IMethodResult.MethodResultStatus.Success Then
+                                objObjectEvents.CacheDrop()
                                 mSysArgs.ShowErr(Me, m)
                                 Return False
                             End If
@@ -644,14 +646,14 @@ Public Class AppUserConnectionListControl
                         .Columns("AppUserConnectionActionID").Visible = False
                         .Columns("Concur Time Stamp").Visible = False
                         If GridEditable Then
-                            ' Every visible column is made read-only. To leave a column editable,
+                            ' Every visible column is made editable. To make a column read-only,
                             ' name it in a Case above Case Else.
                             For Each objColumn As DevExpress.XtraGrid.Columns.GridColumn In .Columns
                                 If objColumn.Visible Then
                                     With objColumn
                                         Select Case .FieldName ' Will set some columns to be readonly - just name them here
                                             Case Else
-                                                .OptionsColumn.AllowEdit = False
+                                                .OptionsColumn.AllowEdit = True
                                         End Select
 
                                     End With

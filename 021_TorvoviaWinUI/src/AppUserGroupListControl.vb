@@ -354,6 +354,7 @@ Public Class AppUserGroupListControl
 			End If
 
 		Catch ex As Exception
+			e.Valid = False
 			mSysArgs.ShowErr(Me, ex)
 		End Try
 
@@ -393,6 +394,7 @@ Public Class AppUserGroupListControl
 						objResult = Me.BusinessObject.OpenDataRow(row)
 
 						If objResult.Result <> IMethodResult.MethodResultStatus.SUCCESS Then
+							Me.objObjectEvents.CacheDrop()
 							mSysArgs.ShowErr(Me, objResult)
 							Return False
 						End If
@@ -472,7 +474,7 @@ Public Class AppUserGroupListControl
 								For Each gridCol In .Columns
 									If gridCol.Visible Then
 										fieldName = gridCol.FieldName
-										gridCol.OptionsColumn.AllowEdit = False
+										gridCol.OptionsColumn.AllowEdit = True
 									End If
 								Next gridCol
 							End If

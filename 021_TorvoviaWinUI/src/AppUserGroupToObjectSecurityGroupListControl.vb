@@ -449,6 +449,7 @@ Public Class AppUserGroupToObjectSecurityGroupListControl
                 e.Valid = True
             End If
         Catch ex As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
         End Try
     End Sub
@@ -499,6 +500,7 @@ Public Class AppUserGroupToObjectSecurityGroupListControl
                     result = Me.BusinessObject.OpenDataRow(gridRow)
 
                     If result.Result <> Interfaces.IMethodResult.MethodResultStatus.Successful Then
+                        Me.objObjectEvents.CacheDrop()
                         mSysArgs.ShowErr(Me, result)
                         Return False
                     End If

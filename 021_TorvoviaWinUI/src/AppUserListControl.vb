@@ -404,6 +404,7 @@ Public Class AppUserListControl
             e.ErrorText = ""
             e.Valid = True
         Catch ex As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
         End Try
     End Sub
@@ -439,6 +440,7 @@ Public Class AppUserListControl
                         Case DataRowState.Added, DataRowState.Modified
                             result = Me.BusinessObject.OpenDataRow(dr)
                             If result.Result <> IMethodResult.MethodResultStatus.Success Then
+                                objObjectEvents.CacheDrop()
                                 mSysArgs.ShowErr(Me, result)
                                 Return False
                             End If

@@ -501,6 +501,7 @@ Partial Public Class AppUserRegistryListControl
                 e.Valid = True
             End If
         Catch ex As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
         End Try
 
@@ -542,6 +543,7 @@ Partial Public Class AppUserRegistryListControl
                         Case DataRowState.Added, DataRowState.Modified
                             result = Me.BusinessObject.OpenDataRow(Row)
                             If Not result.Result = IMethodResult.MethodResultStatus.OK Then
+                                objObjectEvents.CacheDrop()
                                 mSysArgs.ShowErr(Me, result)
                                 Return False
                             End If
@@ -629,7 +631,7 @@ Partial Public Class AppUserRegistryListControl
                     For Each viewColumn As GridColumn In .Columns
                         If viewColumn.Visible Then
                             Dim columnName As String = viewColumn.FieldName
-                            viewColumn.OptionsColumn.AllowEdit = False
+                            viewColumn.OptionsColumn.AllowEdit = True
                         End If
                     Next
                 End If

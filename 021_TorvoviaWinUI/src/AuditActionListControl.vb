@@ -329,6 +329,7 @@ Public Class AuditActionListControl
             End If
 
         Catch ex As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
         End Try
 
@@ -384,6 +385,7 @@ Public Class AuditActionListControl
 
                         r = Me.BusinessObject.OpenDataRow(aRow)
                         If (r.Result <> IMethodResult.MethodResultStatus.Ok) Then
+                            objObjectEvents.CacheDrop()
                             mSysArgs.ShowErr(Me, r)
                             GoTo ExitWithError
                         End If
@@ -474,7 +476,7 @@ ExitWithError:
                                 For Each col In .Columns
                                     If col.Visible Then
                                         fieldname = col.FieldName
-                                        col.OptionsColumn.AllowEdit = False
+                                        col.OptionsColumn.AllowEdit = True
                                     End If
                                     col = Nothing
                                 Next

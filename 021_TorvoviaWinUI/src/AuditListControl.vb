@@ -440,6 +440,7 @@ Public Class AuditListControl
             End If
 
         Catch ex As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
         End Try
 
@@ -487,6 +488,7 @@ Public Class AuditListControl
 
                         result = Me.BusinessObject.OpenDataRow(CType(datarow, DataRow))
                         If result.Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then
+                            objObjectEvents.CacheDrop()
                             mSysArgs.ShowErr(Me, result)
                             Return False
                         End If

@@ -271,6 +271,7 @@ Partial Public Class ComputerRegistryListControl
                 End If
             End If
         Catch ex As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
         End Try
     End Sub
@@ -390,13 +391,12 @@ Partial Public Class ComputerRegistryListControl
                     If GridEditable Then
                         Dim grdCol As DevExpress.XtraGrid.Columns.GridColumn
                         Dim sCol As String
-                        ' When the grid is editable, each visible column is still made
-                        ' non-editable.
+                        ' When the grid is editable, each visible column is made editable.
                         For Each grdCol In .Columns
                             If grdCol.Visible Then
                                 sCol = grdCol.FieldName
 
-                                grdCol.OptionsColumn.AllowEdit = False
+                                grdCol.OptionsColumn.AllowEdit = True
                             End If
                             grdCol = Nothing
                         Next grdCol

@@ -394,6 +394,7 @@ Public Class EmailBacklogListControl
                 e.Valid = True
             End If
         Catch ex As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
         End Try
     End Sub
@@ -433,6 +434,7 @@ Public Class EmailBacklogListControl
                             Case Is = DataRowState.Added, DataRowState.Modified
                                 result = BusinessObject.OpenDataRow(dr)
                                 If result.Result <> IMethodResult.MethodResultStatus.OK Then
+                                    objObjectEvents.CacheDrop()
                                     mSysArgs.ShowErr(Me, result)
                                     Return False
                                 End If
@@ -504,12 +506,12 @@ Public Class EmailBacklogListControl
                         For Each strColumnFieldName As String In lstColumnsToHide
                             UIHelper.DevExpressGrid.HideGridColumn(Me.GridView, strColumnFieldName)
                         Next
-                        ' Only visible columns are set to read-only; hidden columns keep their
+                        ' Only visible columns are set to editable; hidden columns keep their
                         ' editing setting.
                         If GridEditable Then
                             For Each gcEdit As GridColumn In gv.Columns
                                 If gcEdit.Visible Then
-                                    gcEdit.OptionsColumn.AllowEdit = False
+                                    gcEdit.OptionsColumn.AllowEdit = True
                                 End If
                             Next
                         End If

@@ -438,6 +438,7 @@ Public Class ErrorLogListControl
             End If
 
         Catch ex As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
         End Try
 
@@ -481,6 +482,7 @@ Public Class ErrorLogListControl
                                 ' save, since both work on its current values.
                                 myResult = BusinessObject.OpenDataRow(row)
                                 If myResult.Result <> IMethodResult.MethodResultStatus.Success Then
+                                    objObjectEvents.CacheDrop()
                                     mSysArgs.ShowErr(Me, myResult)
                                     Return False
                                 End If
@@ -589,7 +591,7 @@ Public Class ErrorLogListControl
                             For Each col As DevExpress.XtraGrid.Columns.GridColumn In .Columns
                                 If col.Visible Then
                                     fieldName = col.FieldName
-                                    col.OptionsColumn.AllowEdit = False
+                                    col.OptionsColumn.AllowEdit = True
                                 End If
                             Next
                         End If

@@ -317,6 +317,7 @@ Partial Public Class InstallRequirementListControl
                 e.Valid = True
             End If
         Catch ex As Exception
+            e.Valid = False
             Me.mSysArgs.ShowErr(Me, ex)
         End Try
     End Sub
@@ -350,6 +351,7 @@ Partial Public Class InstallRequirementListControl
                         Case DataRowState.Added, DataRowState.Modified
                             result = BusinessObject.OpenDataRow(row)
                             If result.Result <> IMethodResult.MethodResultStatus.Successful Then
+                                objObjectEvents.CacheDrop()
                                 mSysArgs.ShowErr(Me, result)
                                 Return False
                             End If
@@ -426,12 +428,12 @@ Partial Public Class InstallRequirementListControl
                 'Format visible columns
                 Dim foreignKeyDisabled As String
 
-                ' Even in an editable grid, visible columns are made read-only here.
+                ' In an editable grid, visible columns are made editable here.
                 If Me.GridEditable Then
                     For Each column As DevExpress.XtraGrid.Columns.GridColumn In gvInstallRequirement.Columns
                         If column.Visible Then
                             foreignKeyDisabled = column.FieldName
-                            column.OptionsColumn.AllowEdit = False
+                            column.OptionsColumn.AllowEdit = True
                         End If
                         column = Nothing
                     Next

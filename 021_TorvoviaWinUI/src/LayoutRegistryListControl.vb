@@ -414,6 +414,7 @@ Public Class LayoutRegistryListControl ' MUST inherit from BaseListControl for g
 			End If
 
 		Catch ex As Exception
+			e.Valid = False
 			mSysArgs.ShowErr(Me, ex)
 		End Try
 	End Sub
@@ -459,6 +460,7 @@ Public Class LayoutRegistryListControl ' MUST inherit from BaseListControl for g
 				End Select
 				result = Me.BusinessObject.OpenDataRow(dr)
 				If result.Result <> Interfaces.IMethodResult.MethodResultStatus.OK Then
+					objObjectEvents.CacheDrop()
 					mSysArgs.ShowErr(Me, result)
 					Return False
 				End If
@@ -534,7 +536,7 @@ Public Class LayoutRegistryListControl ' MUST inherit from BaseListControl for g
 							For Each col As GridColumn In .Columns
 								If col.Visible Then
 									Dim colname As String = col.FieldName
-									col.OptionsColumn.AllowEdit = False
+									col.OptionsColumn.AllowEdit = True
 								End If
 								col = Nothing
 							Next

@@ -505,16 +505,16 @@ Public Class MinAppLogListControl
 
                             '************************************************************************************************************
                             '* 
-                            '* if editing the grid then set the allowedit property of all columns to false
+                            '* if editing the grid then set the allowedit property of all columns to true
                             '* 
                             '************************************************************************************************************
                             If Me.GridEditable Then
 
                                 For Each lCol In .Columns
                                     If lCol.Visible Then
-                                        'make the column readonly
+                                        'make the column editable
                                         Dim flds As String = lCol.FieldName
-                                        lCol.OptionsColumn.AllowEdit = False
+                                        lCol.OptionsColumn.AllowEdit = True
                                     End If
 
                                     lCol = Nothing

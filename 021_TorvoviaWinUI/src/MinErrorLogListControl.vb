@@ -504,7 +504,7 @@ Public Class MinErrorLogListControl
                      For Each column In .Columns
                         If column.Visible Then
                            fieldname = column.FieldName
-                           column.OptionsColumn.AllowEdit = False
+                           column.OptionsColumn.AllowEdit = True
                         End If
                      Next
                   End If

@@ -344,6 +344,7 @@ Public Class MinTranslationTextListControl
                 e.Valid = True
             End If
         Catch ex As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
         End Try
 

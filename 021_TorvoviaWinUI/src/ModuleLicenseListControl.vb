@@ -483,6 +483,7 @@ Public Class ModuleLicenseListControl
             End If
 
         Catch ex As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
 
         End Try
@@ -531,6 +532,7 @@ Public Class ModuleLicenseListControl
                             result = BusinessObject.OpenDataRow(row)
 
                             If result.Result <> IMethodResult.MethodResultStatus.Success Then
+                                objObjectEvents.CacheDrop()
                                 mSysArgs.ShowErr(Me, result)
                                 Return False
                             End If
@@ -622,14 +624,14 @@ Public Class ModuleLicenseListControl
                         view.Columns("Deleted Date").Visible = Not Me.HideDeleted
                         view.Columns("Concur Time Stamp").Visible = False
 
-                        ' In an editable grid every visible column starts read-only.
+                        ' In an editable grid every visible column starts editable.
                         If Me.GridEditable Then
-                            'Do not allow user to edit any other fields by default
-                            'Override in Descendents to allow edit of a field
+                            'Allow user to edit the visible fields by default
+                            'Override in Descendents to stop edit of a field
                             For Each col As GridColumn In view.Columns
                                 If col.Visible Then
                                     Dim sColumnName As String = col.FieldName
-                                    col.OptionsColumn.AllowEdit = False
+                                    col.OptionsColumn.AllowEdit = True
                                 End If
                             Next
                         End If

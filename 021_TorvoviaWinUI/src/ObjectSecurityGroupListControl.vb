@@ -387,6 +387,7 @@ Public Class ObjectSecurityGroupListControl
             End If
 
         Catch ex As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
         End Try
     End Sub
@@ -441,6 +442,7 @@ Public Class ObjectSecurityGroupListControl
                     result = BusinessObject.OpenDataRow(row)
 
                     If result.Result <> IMethodResult.MethodResultStatus.Success Then
+                        objObjectEvents.CacheDrop()
                         mSysArgs.ShowErr(Me, result)
                         Return False
                     End If
@@ -519,12 +521,12 @@ Public Class ObjectSecurityGroupListControl
                     .Columns("Concur Time Stamp").Visible = False
                     .Columns("Deleted Date").Visible = Not HideDeleted
 
-                    ' Even on an editable grid, every visible column is made read-only.
+                    ' On an editable grid, every visible column is made editable.
                     If GridEditable Then
                         For Each col As DevExpress.XtraGrid.Columns.GridColumn In .Columns
                             If col.Visible Then
                                 Dim fieldName = col.FieldName
-                                col.OptionsColumn.AllowEdit = False
+                                col.OptionsColumn.AllowEdit = True
                             End If
                         Next
                     End If

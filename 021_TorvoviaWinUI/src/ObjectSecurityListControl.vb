@@ -342,6 +342,7 @@ Public Class ObjectSecurityListControl
                 e.Valid = True
             End If
         Catch ex As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
         End Try
     End Sub
@@ -391,6 +392,7 @@ Public Class ObjectSecurityListControl
 
                         saveResult = BusinessObject.OpenDataRow(Row)                        'Load the business object from the datarow
                         If saveResult.Result <> IMethodResult.MethodResultStatus.Success Then
+                            objObjectEvents.CacheDrop()
                             mSysArgs.ShowErr(Me, saveResult)
                             Return False
                         End If
@@ -471,7 +473,7 @@ Public Class ObjectSecurityListControl
                                 For Each c As GridColumn In .Columns
                                     If c.Visible Then
                                         Dim fieldName As String = c.FieldName
-                                        c.OptionsColumn.AllowEdit = False
+                                        c.OptionsColumn.AllowEdit = True
                                     End If
                                 Next
                             End If

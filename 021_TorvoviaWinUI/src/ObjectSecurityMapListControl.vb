@@ -400,6 +400,7 @@ Public Class ObjectSecurityMapListControl : Inherits BaseListControl
                 e.Valid = True
             End If
         Catch ex As System.Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
         End Try
     End Sub
@@ -432,6 +433,7 @@ Public Class ObjectSecurityMapListControl : Inherits BaseListControl
                             'Don't use Clone as it loses server object ID column (must be renamed)
                             thisResult = BusinessObject.OpenDataRow(row)
                             If thisResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK Then
+                                objObjectEvents.CacheDrop()
                                 mSysArgs.ShowErr(Me, thisResult)
                                 Return False
                             End If
@@ -501,7 +503,7 @@ Public Class ObjectSecurityMapListControl : Inherits BaseListControl
                                 For Each col In .Columns
                                     If col.Visible Then
                                         FieldName = col.FieldName
-                                        col.OptionsColumn.AllowEdit = False
+                                        col.OptionsColumn.AllowEdit = True
                                     End If
                                 Next
                             End If

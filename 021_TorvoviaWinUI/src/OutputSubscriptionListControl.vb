@@ -574,6 +574,7 @@ Public Class OutputSubscriptionListControl
             End If
 
         Catch mException As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, mException)
         Finally
         End Try
@@ -746,7 +747,7 @@ Public Class OutputSubscriptionListControl
                             For Each mColumn In .Columns
                                 If mColumn.Visible Then
                                     mFieldName = mColumn.FieldName
-                                    mColumn.OptionsColumn.AllowEdit = False
+                                    mColumn.OptionsColumn.AllowEdit = True
                                 End If
                                 mColumn = Nothing
                             Next

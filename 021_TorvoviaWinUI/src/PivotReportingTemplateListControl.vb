@@ -425,6 +425,7 @@ Partial Public Class PivotReportingTemplateListControl
       End If
 
     Catch ex As Exception
+      e.Valid = False
       mSysArgs.ShowErr(Me, ex)
     End Try
   End Sub
@@ -544,7 +545,7 @@ Partial Public Class PivotReportingTemplateListControl
             For Each column As GridColumn In .Columns
               If column.Visible Then
                 Dim colname = column.FieldName
-                column.OptionsColumn.AllowEdit = False
+                column.OptionsColumn.AllowEdit = True
               End If
             Next
           End If

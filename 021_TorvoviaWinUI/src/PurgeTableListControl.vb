@@ -406,6 +406,7 @@ System.ComponentModel.DesignerSerializationVisibility(Global.System.ComponentMod
             End If
 
         Catch ex As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
         End Try
     End Sub
@@ -527,13 +528,13 @@ System.ComponentModel.DesignerSerializationVisibility(Global.System.ComponentMod
                         Next
 
                         If Me.GridEditable Then
-                            ' Every visible column ends up read-only. Add a Case for a field name
-                            ' to leave that field editable.
+                            ' Every visible column ends up editable. Add a Case for a field name
+                            ' to make that field read-only.
                             For Each col In .Columns
                                 If col.Visible Then
                                     Select Case col.FieldName
                                         Case Else
-                                            col.OptionsColumn.AllowEdit = False
+                                            col.OptionsColumn.AllowEdit = True
                                     End Select
                                 End If
                                 col = Nothing

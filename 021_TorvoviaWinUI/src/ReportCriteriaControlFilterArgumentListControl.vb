@@ -426,6 +426,7 @@ Public Class ReportCriteriaControlFilterArgumentListControl
                 e.Valid = True
             End If
         Catch ex As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
         End Try
 
@@ -538,12 +539,12 @@ Public Class ReportCriteriaControlFilterArgumentListControl
                             UIHelper.DevExpressGrid.HideGridColumn(Me.GridView, ctrlName)
                         Next
 
-                        ' Disable editing on some fields
+                        ' Enable editing on the visible fields
                         If Me.GridEditable Then
                             For Each gc As DevExpress.XtraGrid.Columns.GridColumn In .Columns
                                 If gc.Visible Then
                                     Dim fldName As String = gc.FieldName
-                                    gc.OptionsColumn.AllowEdit = False
+                                    gc.OptionsColumn.AllowEdit = True
                                 End If
                                 gc = Nothing
                             Next

@@ -371,6 +371,7 @@ Public Class ReportCriteriaControlListControl
                 e.Valid = True
             End If
         Catch ex As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
         End Try
     End Sub

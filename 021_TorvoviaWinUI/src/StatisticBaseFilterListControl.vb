@@ -364,6 +364,7 @@ Public Class StatisticBaseFilterListControl
                 e.Valid = True
             End If
         Catch ex As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
         End Try
     End Sub
@@ -401,6 +402,7 @@ Public Class StatisticBaseFilterListControl
 
                     result = Me.BusinessObject.OpenDataRow(row)
                     If result.Result <> Interfaces.IMethodResult.MethodResultStatus.OK Then
+                        objObjectEvents.CacheDrop()
                         mSysArgs.ShowErr(Me, result)
                         Return False
                     End If
@@ -672,11 +674,11 @@ Public Class StatisticBaseFilterListControl
                         Torvovia.WinUI.UIHelper.DevExpressGrid.HideGridColumn(GridView, columnName)
                     Next
 
-                    ' In an editable grid, every visible column is made read-only here.
+                    ' In an editable grid, every visible column is made editable here.
                     If GridEditable Then
                         For Each column As DevExpress.XtraGrid.Columns.GridColumn In Me.GridView.Columns
                             If column.Visible Then
-                                column.OptionsColumn.AllowEdit = False
+                                column.OptionsColumn.AllowEdit = True
                             End If
                         Next
                     End If

@@ -325,6 +325,7 @@ Partial Public Class StatisticCanvasLayoutListControl
                 e.Valid = True
             End If
         Catch ex As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
         End Try
     End Sub
@@ -456,7 +457,7 @@ Partial Public Class StatisticCanvasLayoutListControl
                     For Each objColumn As DevExpress.XtraGrid.Columns.GridColumn In .Columns
                         If objColumn.Visible Then
                             Dim strColumnName As String = objColumn.FieldName
-                            objColumn.OptionsColumn.AllowEdit = False
+                            objColumn.OptionsColumn.AllowEdit = True
                         End If
                     Next
                 End If

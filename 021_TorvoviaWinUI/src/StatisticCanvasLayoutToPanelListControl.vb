@@ -436,6 +436,7 @@ Public Class StatisticCanvasLayoutToPanelListControl
                 e.Valid = True
             End If
         Catch exp As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, exp)
         End Try
     End Sub
@@ -554,13 +555,13 @@ Public Class StatisticCanvasLayoutToPanelListControl
                             UIHelper.DevExpressGrid.HideGridColumn(GridView, column)
                         Next
 
-                        ' In an editable grid, every visible column is still made read-only here.
+                        ' In an editable grid, every visible column is made editable here.
                         If GridEditable Then
                             Dim strEditableColumn As String
                             For Each column As GridColumn In .Columns
                                 If column.Visible Then
                                     strEditableColumn = column.FieldName
-                                    column.OptionsColumn.AllowEdit = False
+                                    column.OptionsColumn.AllowEdit = True
                                 End If
                             Next
                         End If

@@ -422,12 +422,12 @@ Public Class TranslationTypeListControl
                             UIHelper.DevExpressGrid.HideGridColumn(GridView, colName)
                         Next
 
-                        ' Even in an editable grid, every visible column is made read-only.
+                        ' In an editable grid, every visible column is made editable.
                         If GridEditable Then
                             For Each col As GridColumn In .Columns
                                 If col.Visible Then
                                     Dim fn = col.FieldName
-                                    col.OptionsColumn.AllowEdit = False
+                                    col.OptionsColumn.AllowEdit = True
                                 End If
                             Next
                         End If

@@ -1816,8 +1816,9 @@ Partial Public Class UIHelper
     ''' Copies the PNG rendering to the clipboard.
     ''' </summary>
     Public Shared Sub CopyChartToClipboard(ByVal chart As ChartControl)
-        Dim c As System.Drawing.Image = GetImageFromChart(chart)
-        Clipboard.SetImage(c)
+        Using c As System.Drawing.Image = GetImageFromChart(chart)
+            Clipboard.SetImage(c)
+        End Using
     End Sub
 #End Region
 

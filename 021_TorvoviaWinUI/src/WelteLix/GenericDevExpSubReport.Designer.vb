@@ -10,6 +10,10 @@ Partial Class GenericDevExpSubReport
             components.Dispose()
         End If
         MyBase.Dispose(disposing)
+        If disposing Then
+            _headerFont.Dispose()
+            _detailFont.Dispose()
+        End If
     End Sub
 
     'Required by the Reporting Designer

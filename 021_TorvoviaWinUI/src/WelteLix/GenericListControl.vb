@@ -653,12 +653,16 @@ Public Class GenericListControl
     ''' </summary>
     ''' <remarks></remarks>
     Public Overridable Sub DevGridExport()
-        ' The start folder is the exe folder, upper-cased, with "BIN" replaced by "Data". For
-        ' example, C:\App\bin becomes C:\APP\Data.
+        ' The start folder is the "Data" folder beside the nearest folder named "bin" in any
+        ' casing. For example, C:\App\bin\Debug becomes C:\App\Data.
         Dim fdgSaveExport As New SaveFileDialog()
 
         Dim initialDir As String = System.IO.Path.GetDirectoryName(System.Windows.Forms.Application.ExecutablePath.ToString())
-        initialDir = UCase(initialDir).Replace("BIN", "Data")
+        Dim binDir As System.IO.DirectoryInfo = New System.IO.DirectoryInfo(initialDir)
+        Do While binDir IsNot Nothing AndAlso Not String.Equals(binDir.Name, "bin", StringComparison.OrdinalIgnoreCase)
+            binDir = binDir.Parent
+        Loop
+        If binDir IsNot Nothing AndAlso binDir.Parent IsNot Nothing Then initialDir = System.IO.Path.Combine(binDir.Parent.FullName, "Data")
 
         Try
             With fdgSaveExport
@@ -971,10 +975,8 @@ Public Class GenericListControl
         If datColumn.ExtendedProperties.ContainsKey("NumericDisplayData") Then
             Dim tmp = Split(datColumn.ExtendedProperties("NumericDisplayData").ToString, "|")
 
-            ' The grid column is looked up by the DataColumn's Caption. Caption defaults to
-            ' ColumnName, so a table that sets its own caption must keep it equal to the field
-            ' name.
-            With gv.Columns(datColumn.Caption)
+            ' The grid column is looked up by the DataColumn's name, which is its field name.
+            With gv.Columns(datColumn.ColumnName)
                 Select Case tmp(0)
                     Case "N0"
                         .DisplayFormat.FormatType = DevExpress.Utils.FormatType.Numeric
@@ -1065,7 +1067,7 @@ Public Class GenericListControl
     Private UiActionToolStripMenuItems As List(Of ToolStripMenuItem)
 
     ''' <summary>
-    ''' Removes only the action items, so the separator stays in the menu.
+    ''' Removes the action items and their separator from the menu.
     ''' </summary>
     Public Overridable Sub UIActionMenusUnLoad()
         If Me.UiActionToolStripMenuItems Is Nothing Then Exit Sub
@@ -1073,6 +1075,8 @@ Public Class GenericListControl
             RemoveHandler tsm.Click, AddressOf Me.UIActionMenu_Click
             Me.BslContextMenuStrip.Items.Remove(tsm)
         Next
+        Me.BslContextMenuStrip.Items.RemoveByKey("MnuActionsSeparator")
+        Me.UiActionToolStripMenuItems = Nothing
 
     End Sub
 

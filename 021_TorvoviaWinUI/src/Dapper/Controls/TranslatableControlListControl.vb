@@ -368,14 +368,14 @@ Public Class TranslatableControlListControl
                         UIHelper.DevExpressGrid.HideGridColumn(Me.GridView, columnName)
                     Next
 
-                    ' Set columns read only. Not colID
+                    ' Set columns editable. Not colID
                     If Me.GridEditable Then
                         ' default the state to what is in the properties window
-                        ' Set the state of columns AllowFocus and AllowEdit I.E. ReadOnly
+                        ' Set the state of columns AllowFocus and AllowEdit I.E. editable
                         For Each oColumn As DevExpress.XtraGrid.Columns.GridColumn In .Columns
                             If oColumn.Visible Then
                                 Dim columnName As String = oColumn.FieldName
-                                oColumn.OptionsColumn.AllowEdit = False
+                                oColumn.OptionsColumn.AllowEdit = True
                             End If
                         Next 'oColumn
                     End If

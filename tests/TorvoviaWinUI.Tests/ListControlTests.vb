@@ -178,4 +178,38 @@ Public Class ListControlTests
         Assert.Empty(dialogs.Texts)
     End Sub
 
+    <Fact>
+    Public Sub AnOrdinaryUsersDeleteFromTheStatisticFilterListOnlyMarksTheRecordDeleted()
+        Dim coreApp As New CoreApplication(
+            $"Data Source=127.0.0.1,1433;Initial Catalog=UiTest{Guid.NewGuid().ToString("N").Substring(0, 8)};User ID=sa;Password=sa", False)
+        Assert.True(coreApp.Login("admin", "admin", False))
+        Dim winApp As New Torvovia.WinUI.Application(coreApp)
+        Dim filter As New StatisticFilter(coreApp.SysArgs)
+        filter.AddNew()
+        filter.Value = "Hayward"
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, filter.SaveRecord().Result)
+
+        Using host As New Form
+            Dim list As New Torvovia.WinUI.StatisticFilterListControl With {.Dock = DockStyle.Fill}
+            host.Controls.Add(list)
+            host.Show()
+            list.Init(coreApp.SysArgs)
+            list.RefreshData()
+            list.GridView.FocusedRowHandle = 0
+            Dim answer As New Timer With {.Interval = 200}
+            AddHandler answer.Tick, Sub()
+                                        For Each f As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                                            f.DialogResult = DialogResult.Yes
+                                        Next
+                                    End Sub
+            answer.Start()
+            FindControls(Of Button)(list).Single(Function(b) b.Name = "btnDelete").PerformClick()
+            answer.Stop()
+        End Using
+        ' Only a Torvovia user may delete for good: the record stays, dated deleted.
+        Dim deleted As New StatisticFilter(coreApp.SysArgs)
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, deleted.OpenRecord(filter.ID).Result)
+        Assert.NotEqual(Torvovia.Interfaces.Constants.EmptyDateValue, deleted.DeletedDate)
+    End Sub
+
 End Class

@@ -426,6 +426,7 @@ Public Class ReportCriteriaControlFilterArgumentListControl
                 e.Valid = True
             End If
         Catch ex As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
         End Try
 
@@ -456,6 +457,7 @@ Public Class ReportCriteriaControlFilterArgumentListControl
                         Case DataRowState.Added, DataRowState.Modified
                             mr = BusinessObject.OpenDataRow(dr)
                             If mr.Result <> IMethodResult.MethodResultStatus.Success Then
+                                Me.objObjectEvents.CacheDrop()
                                 Me.mSysArgs.ShowErr(Me, mr)
                                 Return False
                             End If
@@ -514,7 +516,7 @@ Public Class ReportCriteriaControlFilterArgumentListControl
                         visibleControls.Add(.Columns(0).FieldName)
 
                         visibleControls.Add("ReportCriteriaControlID")
-                        If Me.ReportCriteriaControlID = Guid.Empty Then
+                        If Not Me.ReportCriteriaControlID = Interfaces.Constants.EmptyGuidValue AndAlso Not Me.ReportCriteriaControlID = Guid.Empty Then
                             visibleControls.Add("Report")
                         End If
 
@@ -537,12 +539,12 @@ Public Class ReportCriteriaControlFilterArgumentListControl
                             UIHelper.DevExpressGrid.HideGridColumn(Me.GridView, ctrlName)
                         Next
 
-                        ' Disable editing on some fields
+                        ' Enable editing on the visible fields
                         If Me.GridEditable Then
                             For Each gc As DevExpress.XtraGrid.Columns.GridColumn In .Columns
                                 If gc.Visible Then
                                     Dim fldName As String = gc.FieldName
-                                    gc.OptionsColumn.AllowEdit = False
+                                    gc.OptionsColumn.AllowEdit = True
                                 End If
                                 gc = Nothing
                             Next

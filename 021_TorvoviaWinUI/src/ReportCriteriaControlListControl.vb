@@ -371,6 +371,7 @@ Public Class ReportCriteriaControlListControl
                 e.Valid = True
             End If
         Catch ex As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
         End Try
     End Sub
@@ -411,6 +412,7 @@ Public Class ReportCriteriaControlListControl
                                 methodResult = Me.BusinessObject.OpenDataRow(curRow)
                                 If methodResult.Result <> IMethodResult.MethodResultStatus.Success Then
 
+                                    objObjectEvents.CacheDrop()
                                     Me.mSysArgs.ShowErr(Me, methodResult)
 
                                     Return False
@@ -501,7 +503,7 @@ Public Class ReportCriteriaControlListControl
                         For Each col In gView.Columns
                             If col.Visible Then
                                 key = col.FieldName
-                                col.OptionsColumn.AllowEdit = False
+                                col.OptionsColumn.AllowEdit = True
                             End If
                         Next
                     End If

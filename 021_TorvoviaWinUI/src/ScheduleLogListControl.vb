@@ -434,6 +434,7 @@ Public Class ScheduleLogListControl
                 e.Valid = True
             End If
         Catch ex As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
         End Try
     End Sub
@@ -473,6 +474,7 @@ Public Class ScheduleLogListControl
                         Case DataRowState.Added, DataRowState.Modified
                             method = BusinessObject.OpenDataRow(row)
                             If method.Result <> IMethodResult.MethodResultStatus.Success Then
+                                objObjectEvents.CacheDrop()
                                 mSysArgs.ShowErr(Me, method)
                                 Return False
                             End If

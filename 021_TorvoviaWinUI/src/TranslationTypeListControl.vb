@@ -318,6 +318,7 @@ Public Class TranslationTypeListControl
             End If
 
         Catch ex As Exception
+            e.Valid = False
             mSysArgs.ShowErr(Me, ex)
         End Try
     End Sub
@@ -353,6 +354,7 @@ Public Class TranslationTypeListControl
                             Dim text As IMethodResult = BusinessObject.OpenDataRow(dRow)
 
                             If text.Result <> IMethodResult.MethodResultStatus.OK Then
+                                objObjectEvents.CacheDrop()
                                 mSysArgs.ShowErr(Me, text)
                                 Return False
                             End If
@@ -420,12 +422,12 @@ Public Class TranslationTypeListControl
                             UIHelper.DevExpressGrid.HideGridColumn(GridView, colName)
                         Next
 
-                        ' Even in an editable grid, every visible column is made read-only.
+                        ' In an editable grid, every visible column is made editable.
                         If GridEditable Then
                             For Each col As GridColumn In .Columns
                                 If col.Visible Then
                                     Dim fn = col.FieldName
-                                    col.OptionsColumn.AllowEdit = False
+                                    col.OptionsColumn.AllowEdit = True
                                 End If
                             Next
                         End If

@@ -40,14 +40,10 @@ Public Class AppLogEdit
         End Try
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub AppLogEdit_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             ' Icon loading errors are ignored, and the form keeps its default icon.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(AppLog).Name), Bitmap).GetHicon
-            Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(AppLog).Name), Bitmap))
         Catch
         End Try
     End Sub

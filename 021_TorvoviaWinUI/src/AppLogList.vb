@@ -116,14 +116,10 @@ Public Class AppLogList
 
 #Region " Overriden BaseForm Form Events"
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub AppLogList_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             ' If the object image cannot be loaded, the icon from the form resources is kept.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(AppLog).Name), Bitmap).GetHicon
-            Icon = CType(Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(AppLog).Name), Bitmap))
         Catch
         End Try
     End Sub

@@ -81,16 +81,12 @@ Public Class AppObjectAuditActionToRecordEdit
 
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub AppObjectAuditActionToRecordEdit_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
 
             ' If the image is missing or not a Bitmap, the error is swallowed and the form keeps
             ' its default icon.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(AppObjectAuditActionToRecord).Name), System.Drawing.Bitmap).GetHicon
-            Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(AppObjectAuditActionToRecord).Name), System.Drawing.Bitmap))
         Catch
         End Try
 

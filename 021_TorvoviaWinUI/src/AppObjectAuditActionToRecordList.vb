@@ -80,15 +80,11 @@ Public Class AppObjectAuditActionToRecordList
         End If
         Close()
     End Sub
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub AppObjectAuditActionToRecordList_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             ' Any failure loading or converting the object image is ignored and the form keeps its
             ' default icon.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(AppObjectAuditActionToRecord).Name), Bitmap).GetHicon
-            Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(AppObjectAuditActionToRecord).Name), Bitmap))
         Catch
         End Try
     End Sub

@@ -68,14 +68,10 @@ Public Class AppRegistryEdit
         End Try
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub AppRegistryEdit_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             ' A missing or bad icon image is ignored and the form keeps its default icon.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(Core.AppRegistry).Name), Bitmap).GetHicon
-            Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(Core.AppRegistry).Name), Bitmap))
         Catch
         End Try
     End Sub

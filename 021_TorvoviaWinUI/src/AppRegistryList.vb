@@ -101,14 +101,10 @@ Public Class AppRegistryList
         Me.Close()
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub AppRegistryList_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             'SET THE ICON
-            Dim hIcon As IntPtr = DirectCast(ObjectImageManager.LoadObjectImage(GetType(Core.AppRegistry).Name), Bitmap).GetHicon
-            Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(DirectCast(ObjectImageManager.LoadObjectImage(GetType(Core.AppRegistry).Name), Bitmap))
         Catch
             'INGNORE IMAGE LOAD ERRORS
         End Try

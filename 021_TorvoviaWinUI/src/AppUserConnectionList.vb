@@ -109,18 +109,14 @@ Public Class AppUserConnectionList
         Me.Close()
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub AppUserConnectionList_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             'SET THE ICON
-            Dim hIcon As IntPtr = DirectCast(ObjectImageManager.LoadObjectImage(GetType(Core.AppUserConnection).Name), Bitmap).GetHicon
-            Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(DirectCast(ObjectImageManager.LoadObjectImage(GetType(Core.AppUserConnection).Name), Bitmap))
 
             ' This shares the icon's Try block, so an icon load failure also skips setting the
             ' skin colour.
             Me.BackColor = UIHelper.GetCurrentSkinColor
-            DestroyIcon(hIcon)
         Catch
             'INGNORE IMAGE LOAD ERRORS
         End Try

@@ -52,14 +52,10 @@ Public Class AppUserEdit
         End Try
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub AppUserEdit_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             ' If the icon cannot be loaded, the form keeps its designer icon.
-            Dim hIcon As IntPtr = DirectCast(ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.AppUser).Name), System.Drawing.Bitmap).GetHicon
-            Me.Icon = CType(Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(DirectCast(ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.AppUser).Name), System.Drawing.Bitmap))
         Catch
         End Try
     End Sub

@@ -46,14 +46,10 @@ Public Class AppUserGroupEdit
         End Try
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub AppUserGroupEdit_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             ' If the object image cannot be loaded, the designer icon stays.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(AppUserGroup).Name), Bitmap).GetHicon
-            Me.Icon = CType(Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(AppUserGroup).Name), Bitmap))
         Catch
             ' do not display icon.
         End Try

@@ -40,14 +40,10 @@ Public Class AppUserGroupToObjectSecurityGroupEdit
            mSysArgs.ShowErr(System.Reflection.MethodInfo.GetCurrentMethod().Name, ex)
         End Try
     End Sub
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub AppUserGroupToObjectSecurityGroupEdit_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             ' Any failure loading the icon is ignored and the default icon stays.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(AppUserGroupToObjectSecurityGroup).Name), System.Drawing.Bitmap).GetHicon
-            Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(AppUserGroupToObjectSecurityGroup).Name), System.Drawing.Bitmap))
         Catch
         End Try
     End Sub

@@ -79,14 +79,10 @@ Public Class AppUserGroupToObjectSecurityGroupList
         Me.Close()
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub AppUserGroupToObjectSecurityGroupList_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             ' Any failure to load the icon is ignored, and the form keeps its default icon.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(Core.AppUserGroupToObjectSecurityGroup).Name), System.Drawing.Bitmap).GetHicon
-            Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(Core.AppUserGroupToObjectSecurityGroup).Name), System.Drawing.Bitmap))
         Catch
         End Try
     End Sub

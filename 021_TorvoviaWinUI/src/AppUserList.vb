@@ -63,15 +63,11 @@ Public Class AppUserList : Inherits Torvovia.WinUI.BaseForms.BaseListForm
         Me.Close()
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub AppUserList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             ' Any failure to load or convert the image is ignored and the form keeps its default
             ' icon.
-            Dim hIcon As IntPtr = DirectCast(ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.AppUser).Name), System.Drawing.Bitmap).GetHicon
-            Me.Icon = CType(Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(DirectCast(ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.AppUser).Name), System.Drawing.Bitmap))
         Catch
         End Try
     End Sub

@@ -98,8 +98,6 @@ Partial Public Class AppUserRegistryEdit
         End Try
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     ''' <summary>
     ''' Handles the Load Event of the AppUserRegistryEdit Control.
     ''' </summary>
@@ -109,9 +107,7 @@ Partial Public Class AppUserRegistryEdit
     Private Sub AppUserRegistryEdit_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             ' A missing or failed icon image leaves the default icon in place.
-            Dim hIcon As IntPtr = DirectCast(ObjectImageManager.LoadObjectImage(GetType(AppUserRegistry).Name), System.Drawing.Bitmap).GetHicon
-            Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(DirectCast(ObjectImageManager.LoadObjectImage(GetType(AppUserRegistry).Name), System.Drawing.Bitmap))
         Catch
         End Try
     End Sub

@@ -96,15 +96,11 @@ Public Class AppUserRegistryList
 
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub AppUserRegistryList_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Try
             ' If the icon cannot be loaded, the error is ignored and the form keeps its default
             ' icon.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(AppUserRegistry).Name), Bitmap).GetHicon
-            Me.Icon = CType(Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(AppUserRegistry).Name), Bitmap))
         Catch
         End Try
     End Sub

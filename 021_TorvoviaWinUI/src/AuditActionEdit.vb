@@ -46,14 +46,10 @@ Partial Public Class AuditActionEdit
         End Try
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub AuditActionEdit_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             ' A missing or unreadable image leaves the default icon, because the error is ignored.
-            Dim hIcon As IntPtr = DirectCast(ObjectImageManager.LoadObjectImage(GetType(Core.AuditAction).Name), Drawing.Bitmap).GetHicon
-            Me.Icon = CType(Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(DirectCast(ObjectImageManager.LoadObjectImage(GetType(Core.AuditAction).Name), Drawing.Bitmap))
         Catch
         End Try
     End Sub

@@ -125,8 +125,6 @@ Public Class AuditActionList
 
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     ''' <summary>
     ''' Put the Audit Action icon on the form.
     ''' </summary>
@@ -134,9 +132,7 @@ Public Class AuditActionList
         Try
             ' The icon is looked up by the type name of Core.AuditAction. If no image is found or
             ' the cast fails, the designer icon stays.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(Core.AuditAction).Name), Bitmap).GetHicon
-            Me.Icon = CType(Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(Core.AuditAction).Name), Bitmap))
         Catch
             '  Ignore any errors here but just means the correct icon is not displayed
         End Try

@@ -136,8 +136,6 @@ Public Class AuditList
 
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     ''' <summary>
     ''' Put the Audit icon on the form.
     ''' </summary>
@@ -145,9 +143,7 @@ Public Class AuditList
         Try
             ' The icon is looked up by the type name of Core.Audit. If no image is found or the
             ' cast fails, the designer icon stays.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(Core.Audit).Name), Bitmap).GetHicon
-            Me.Icon = CType(Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(Core.Audit).Name), Bitmap))
         Catch
             '  Ignore any errors here but just means the correct icon is not displayed
         End Try

@@ -66,8 +66,6 @@ Public Class ComputerRegistryEdit
         End Try
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     ''' <summary>
     ''' Form Loaded
     ''' </summary>
@@ -78,9 +76,7 @@ Public Class ComputerRegistryEdit
         Try
             ' If the icon cannot be loaded, the error is swallowed and the form keeps its default
             ' icon.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(ComputerRegistry).Name), Bitmap).GetHicon
-            Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(ComputerRegistry).Name), Bitmap))
         Catch ex As System.Exception
         End Try
     End Sub

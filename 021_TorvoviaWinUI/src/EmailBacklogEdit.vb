@@ -54,15 +54,11 @@ Public Class EmailBacklogEdit : Inherits BaseForms.BaseEditForm
         End Try
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub EmailBacklogEdit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             ' A missing or unloadable image leaves the default icon. The error is ignored so the
             ' form still loads.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(EmailBacklog).Name), Bitmap).GetHicon
-            Me.Icon = CType(Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(EmailBacklog).Name), Bitmap))
         Catch ex As Exception
         End Try
     End Sub

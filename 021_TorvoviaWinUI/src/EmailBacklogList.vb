@@ -77,15 +77,11 @@ Public Class EmailBacklogList
     Me.Close()
   End Sub
 
-  Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
   Private Sub EmailBacklogList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
     Try
       ' Any failure to load or convert the image is ignored, and the form keeps its default icon.
       Dim objImage = DirectCast(ObjectImageManager.LoadObjectImage(GetType(EmailBacklog).Name), System.Drawing.Bitmap)
-      Dim hIcon As IntPtr = objImage.GetHicon
-      Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-      DestroyIcon(hIcon)
+      Me.Icon = ObjectImageManager.IconFromBitmap(objImage)
     Catch
       'Ignore errors
     End Try

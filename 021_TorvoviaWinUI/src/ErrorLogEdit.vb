@@ -57,16 +57,12 @@ Partial Public Class ErrorLogEdit
 
 	End Sub
 
-	Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
 	Private Sub ErrorLogEdit_Load(sender As Object, e As EventArgs) _
 		Handles Me.Load
 
 		Try
 			' Any failure loading the icon is ignored and the default icon stays.
-			Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(ErrorLog).Name), System.Drawing.Bitmap).GetHicon
-			Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-			DestroyIcon(hIcon)
+			Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(ErrorLog).Name), System.Drawing.Bitmap))
 		Catch
 		End Try
 

@@ -60,14 +60,10 @@ Public Class InstallRequirementEdit
 
 #Region "Form Load / Close"
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub InstallRequirementEdit_Load(sender As Object, e As System.EventArgs) Handles Me.Load
         Try
             ' Failure to load the image is ignored and the form keeps its default icon.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(InstallRequirement).Name), Bitmap).GetHicon
-            Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(InstallRequirement).Name), Bitmap))
         Catch ex As Exception
         End Try
     End Sub 'Form

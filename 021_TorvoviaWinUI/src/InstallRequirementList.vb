@@ -76,15 +76,11 @@ Public Class InstallRequirementList
 
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub InstallRequirementList_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Try 'Load our object icon
             ' If the icon cannot be loaded, the form keeps its default icon.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(InstallRequirement).Name), System.Drawing.Bitmap).GetHicon
-            Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(InstallRequirement).Name), System.Drawing.Bitmap))
         Catch
         End Try
     End Sub

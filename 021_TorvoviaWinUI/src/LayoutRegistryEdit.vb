@@ -64,15 +64,11 @@ Public Class LayoutRegistryEdit
 
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub LayoutRegistryEdit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         '  Change the icon to the same icon displayed in the navigation menu
         Try
             ' If no image is found, the default icon stays and the error is ignored.
-            Dim hIcon As IntPtr = DirectCast(ObjectImageManager.LoadObjectImage(GetType(LayoutRegistry).Name), Bitmap).GetHicon
-            Icon = CType(Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Icon = ObjectImageManager.IconFromBitmap(DirectCast(ObjectImageManager.LoadObjectImage(GetType(LayoutRegistry).Name), Bitmap))
         Catch
         End Try
     End Sub

@@ -52,13 +52,9 @@ Public Class MinAppLogEdit
         End Try
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub AppLogEdit_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
-            Dim hIcon As IntPtr = CType(Torvovia.WinUI.ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.AppLog).Name), System.Drawing.Bitmap).GetHicon
-            Me.Icon = CType(Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(CType(Torvovia.WinUI.ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.AppLog).Name), System.Drawing.Bitmap))
         Catch
 
         End Try

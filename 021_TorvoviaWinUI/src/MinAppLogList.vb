@@ -110,17 +110,13 @@ Public Class MinAppLogList
 
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub AppLogList_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
 
         Try
             ' Any failure loading the image is ignored and the designer icon is kept.
             Dim bmpFromResource As Bitmap = CType(Torvovia.WinUI.ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.AppLog).Name), Bitmap)
             Dim picIcon As Bitmap = bmpFromResource
-            Dim hIcon As IntPtr = picIcon.GetHicon
-            Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(picIcon)
         Catch
         End Try
 

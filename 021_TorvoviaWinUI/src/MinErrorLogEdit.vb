@@ -255,14 +255,10 @@ Public Class MinErrorLogEdit
         End Try
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub ErrorLogEdit_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             ' Any failure loading the icon is ignored and the form keeps its default icon.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.ErrorLog).Name), Bitmap).GetHicon
-            Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.ErrorLog).Name), Bitmap))
         Catch
         End Try
     End Sub

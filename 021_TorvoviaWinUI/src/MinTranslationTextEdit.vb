@@ -68,14 +68,10 @@ Partial Public Class MinTranslationTextEdit
         End Try
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub TranslationTextEdit_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ' A missing or unusable image leaves the default icon; the error is ignored.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(TranslationText).Name), System.Drawing.Bitmap).GetHicon
-            Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(TranslationText).Name), System.Drawing.Bitmap))
         Catch
         End Try
 

@@ -97,17 +97,13 @@ Public Class MinTranslationTextList
         Me.Close()
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub TranslationTextList_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' A missing or unreadable image leaves the default icon and never stops the form from
         ' loading.
         Try
             Dim Bitmap As System.Drawing.Bitmap
             Bitmap = ObjectImageManager.LoadObjectImage(GetType(TranslationText).Name)
-            Dim hIcon As IntPtr = Bitmap.GetHicon
-            Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(Bitmap)
         Catch
         End Try
     End Sub

@@ -79,14 +79,10 @@ Public Class ModuleLicenseEdit
     End Sub
 
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub ModuleLicenseEdit_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' A missing or non-bitmap image only leaves the default icon, so the form still loads.
         Try
-            Dim hIcon As IntPtr = DirectCast(ObjectImageManager.LoadObjectImage(GetType(ModuleLicense).Name), Bitmap).GetHicon
-            Me.Icon = CType(Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(DirectCast(ObjectImageManager.LoadObjectImage(GetType(ModuleLicense).Name), Bitmap))
         Catch
             'Eat it!
         End Try

@@ -73,8 +73,6 @@ Public Class ObjectSecurityGroupEdit
         End Try
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     ''' <summary>
     '''     Handles the Load event of the ObjectSecurityGroupEdit control.
     ''' </summary>
@@ -84,9 +82,7 @@ Public Class ObjectSecurityGroupEdit
         Handles MyBase.Load
         Try
             ' Any failure loading the icon is ignored, and the form keeps its default icon.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(ObjectSecurityGroup).Name), System.Drawing.Bitmap).GetHicon
-            Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(ObjectSecurityGroup).Name), System.Drawing.Bitmap))
         Catch
         End Try
     End Sub

@@ -95,15 +95,11 @@ Public Class ObjectSecurityGroupList
 
 	End Sub
 
-	Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
 	Private Sub ObjectSecurityGroupList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
 		Try
             ' A missing or unusable image only leaves the default icon, so errors are swallowed.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(Core.ObjectSecurityGroup).Name), Drawing.Bitmap).GetHicon
-            Me.Icon = CType(Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(Core.ObjectSecurityGroup).Name), Drawing.Bitmap))
 		Catch ex As Exception
 		End Try
 

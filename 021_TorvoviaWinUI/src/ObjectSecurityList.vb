@@ -94,15 +94,11 @@ Public Class ObjectSecurityList
 
 	End Sub
 
-	Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
 	Private Sub ObjectSecurityList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
 		Try
             ' Icon loading failures are ignored; the form keeps its default icon.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(Core.ObjectSecurity).Name), Drawing.Bitmap).GetHicon
-            Me.Icon = CType(Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(Core.ObjectSecurity).Name), Drawing.Bitmap))
 		Catch ex As Exception
 		End Try
 

@@ -79,14 +79,10 @@ Public Class ObjectSecurityMapEdit
     End Try
   End Sub
 
-  Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
   Private Sub ObjectSecurityMapEdit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
     Try
       ' If the icon fails to load, the error is ignored and the default icon stays.
-      Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(ObjectSecurityMap).Name), System.Drawing.Bitmap).GetHicon
-      Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-      DestroyIcon(hIcon)
+      Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(ObjectSecurityMap).Name), System.Drawing.Bitmap))
     Catch ex As Exception
     End Try
   End Sub

@@ -61,15 +61,11 @@ Public Class ObjectSecurityMapList
         Me.Close()
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub ObjectSecurityMapList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Any failure loading the image is ignored and the form keeps its default icon.
         Try
             Dim bm = DirectCast(ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.ObjectSecurityMap).Name), Bitmap)
-            Dim hIcon As IntPtr = bm.GetHicon
-            Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(bm)
         Catch
         End Try
     End Sub

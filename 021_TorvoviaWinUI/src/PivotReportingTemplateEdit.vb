@@ -173,18 +173,14 @@ Public Class PivotReportingTemplateEdit
         End Try
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub PivotReportingTemplateEdit_Load(sender As Object, e As System.EventArgs) Handles Me.Load
         Try
             ' PivotReport.FormIcon, when set, replaces the icon built from the object image. Any
             ' failure keeps the form's default icon.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(PivotReportingTemplate).Name), System.Drawing.Bitmap).GetHicon
-            Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(PivotReportingTemplate).Name), System.Drawing.Bitmap))
             If PivotReport.FormIcon IsNot Nothing Then
                 Me.Icon = PivotReport.FormIcon
             End If
-            DestroyIcon(hIcon)
         Catch
             '[Ignore] Keep the default icon
         End Try

@@ -822,14 +822,10 @@ Public Class ReportCriteriaControlFilterArgumentEdit
 
 #End Region
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub ReportCriteriaControlFilterArgumentEdit_Load(sender As Object, e As System.EventArgs) Handles Me.Load
         Try
             ' If the image cannot be loaded, the form keeps its default icon.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(ReportCriteriaControlFilterArgument).Name), Bitmap).GetHicon
-            Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(ReportCriteriaControlFilterArgument).Name), Bitmap))
         Catch
         End Try
     End Sub

@@ -99,15 +99,11 @@ Public Class ScheduleLogEdit
         End Try
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub ScheduleLogEdit_Load(sender As Object, e As System.EventArgs) _
         Handles Me.Load
         'Set the form icon to the class icon
         Try
-            Dim hIcon As IntPtr = DirectCast(ObjectImageManager.LoadObjectImage(GetType(Core.ScheduleLog).Name), Drawing.Bitmap).GetHicon
-            Me.Icon = CType(Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(DirectCast(ObjectImageManager.LoadObjectImage(GetType(Core.ScheduleLog).Name), Drawing.Bitmap))
 
         Catch
             'Ignore exceptions as the class icon may not be loaded

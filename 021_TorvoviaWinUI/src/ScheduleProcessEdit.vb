@@ -121,7 +121,7 @@ Public Class ScheduleProcessEdit
         ' Show runs Load, which sets the object icon first. This line then replaces it, so forms
         ' opened here end with the RadSchedule icon.
         Using bmp As Bitmap = My.Resources.RadSchedule
-            Me.Icon = IconFromBitmap(bmp)
+            Me.Icon = ObjectImageManager.IconFromBitmap(bmp)
         End Using
     End Sub
 
@@ -318,28 +318,12 @@ Public Class ScheduleProcessEdit
 #Region " Form Load/Show/Close "
     Private mListSource As IFormListHelper   'This can/should be used to Activate Tabs on this form.
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
-    Private Shared Function IconFromBitmap(ByVal bmp As Bitmap) As System.Drawing.Icon
-        Dim hIcon As IntPtr = bmp.GetHicon()
-        Try
-            Using tmp As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
-                Return DirectCast(tmp.Clone(), System.Drawing.Icon)
-            End Using
-        Finally
-            Try
-                DestroyIcon(hIcon)
-            Catch
-            End Try
-        End Try
-    End Function
-
 
     Private Sub ScheduleProcessEdit_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             ' Any failure loading the icon is ignored, and the current icon stays.
             Using bmp As Bitmap = DirectCast(ObjectImageManager.LoadObjectImage(GetType(ScheduleProcess).Name), Bitmap)
-                Me.Icon = IconFromBitmap(bmp)
+                Me.Icon = ObjectImageManager.IconFromBitmap(bmp)
             End Using
         Catch
         End Try

@@ -46,15 +46,11 @@ Public Class StatisticCanvasLayoutEdit
         End Try
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub StatisticCanvasLayoutEdit_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             ' A missing or unreadable object image only leaves the default icon, so the failure is
             ' ignored.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(StatisticCanvasLayout).Name), Bitmap).GetHicon
-            Me.Icon = CType(Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(StatisticCanvasLayout).Name), Bitmap))
         Catch
         End Try
     End Sub

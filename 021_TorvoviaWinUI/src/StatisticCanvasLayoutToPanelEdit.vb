@@ -52,14 +52,10 @@ Partial Public Class StatisticCanvasLayoutToPanelEdit
         End Try
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub StatisticCanvasLayoutToPanelEdit_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             ' If the image cannot be loaded or converted, the form keeps its default icon.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(StatisticCanvasLayoutToPanel).Name), Bitmap).GetHicon
-            Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(StatisticCanvasLayoutToPanel).Name), Bitmap))
         Catch
         End Try
     End Sub

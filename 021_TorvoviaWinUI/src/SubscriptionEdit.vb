@@ -5,20 +5,6 @@ Imports Torvovia.Interfaces
 Public Class SubscriptionEdit
   Private mListSource As IFormListHelper
 
-  Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
-
-  Private Shared Function IconFromBitmap(bmp As Bitmap) As Drawing.Icon
-    Dim hIcon As IntPtr = bmp.GetHicon
-    Try
-      Return CType(Drawing.Icon.FromHandle(hIcon).Clone, Drawing.Icon)
-    Finally
-      Try
-        DestroyIcon(hIcon)
-      Catch
-      End Try
-    End Try
-  End Function
-
   Private Sub SubscriptionEdit_AddButtonClicked(ByRef cancel As Boolean) Handles Me.AddButtonClicked
     EditCtrl.AddNew()
   End Sub
@@ -60,7 +46,7 @@ Public Class SubscriptionEdit
   Private Sub SubscriptionEdit_Load(sender As Object, e As EventArgs) Handles Me.Load
     Try
       ' A missing or unreadable image leaves the default icon.
-      Me.Icon = IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(Subscription).Name), Bitmap))
+      Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(Subscription).Name), Bitmap))
     Catch
     End Try
   End Sub
@@ -202,7 +188,7 @@ Public Class SubscriptionEdit
     End With
     Me.Show()
     ' This icon replaces the one set in Load.
-    Me.Icon = IconFromBitmap(My.Resources.RadSchedule)
+    Me.Icon = ObjectImageManager.IconFromBitmap(My.Resources.RadSchedule)
   End Sub
   Private Sub ListControlsLoad()
     Dim ftpFa As FtpAccess.FilterArguments

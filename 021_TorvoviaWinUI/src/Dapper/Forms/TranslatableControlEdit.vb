@@ -475,14 +475,10 @@ Public Class TranslatableControlEdit
 #End Region
 
 #Region "Handles"
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub TranslatableControlEdit_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             ' If the icon cannot be loaded, the form keeps its current icon.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(DapperBusinessObjects.TranslatableControl).Name), Bitmap).GetHicon
-            Me.Icon = CType(Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-            DestroyIcon(hIcon)
+            Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(DapperBusinessObjects.TranslatableControl).Name), Bitmap))
         Catch
 
         End Try

@@ -85,14 +85,10 @@ Namespace Dapper.Forms
             Me.Close()
         End Sub
 
-        Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
         Private Sub TranslatableControlList_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
             Try
                 ' Any failure loading the icon is ignored and the form keeps its default icon.
-                Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(TranslatableControl).Name), Bitmap).GetHicon
-                Me.Icon = CType(Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-                DestroyIcon(hIcon)
+                Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(TranslatableControl).Name), Bitmap))
             Catch ex As Exception
                 'do nothing
             End Try

@@ -165,19 +165,12 @@ Public Class OutputSubscriptionEdit
         Try
             ' Any failure to load the icon is ignored, and the default icon stays.
             Using bmp As System.Drawing.Bitmap = CType(ObjectImageManager.LoadObjectImage(GetType(OutputSubscription).Name), System.Drawing.Bitmap)
-                Dim hIcon As IntPtr = bmp.GetHicon()
-                Try
-                    Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-                Finally
-                    DestroyIcon(hIcon)
-                End Try
+                Me.Icon = ObjectImageManager.IconFromBitmap(bmp)
             End Using
         Catch
         End Try
     End Sub
 #End Region
-
-    Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
 
 #Region " OutputSubscriptionEdit_Shown "
     Private Sub OutputSubscriptionEdit_Shown(sender As Object, e As System.EventArgs) Handles Me.Shown

@@ -1,5 +1,4 @@
 Imports System.ComponentModel
-Imports System.Runtime.InteropServices
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
 Imports Torvovia.WinUI.Application
@@ -9,10 +8,6 @@ Public Class OutputSubscriptionList
     Inherits BaseListForm
 
     Private mSelectMessageID As Long
-
-    <DllImport("user32.dll")>
-    Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
-    End Function
 
     Public Sub New()
         Me.New(BaseBusinessClass.SysArgsCommon)
@@ -96,13 +91,9 @@ Public Class OutputSubscriptionList
             ' Any failure loading the icon is ignored so the form still opens with its default
             ' icon.
             Dim bmp As System.Drawing.Bitmap = CType(ObjectImageManager.LoadObjectImage(GetType(OutputSubscription).Name), System.Drawing.Bitmap)
-            Dim hIcon As IntPtr = bmp.GetHicon
             Try
-                Using tmpIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
-                    Me.Icon = CType(tmpIcon.Clone(), System.Drawing.Icon)
-                End Using
+                Me.Icon = ObjectImageManager.IconFromBitmap(bmp)
             Finally
-                DestroyIcon(hIcon)
                 bmp.Dispose()
             End Try
         Catch

@@ -15,7 +15,6 @@ Public Class PivotReportingTemplateList
 
     Private mSelectMessageID As Long
     Dim _ApplicationIndex As Constants.ApplicationIndex
-    Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
     'EVENT PROCEDURES
 
     Public Sub New()
@@ -206,18 +205,12 @@ Public Class PivotReportingTemplateList
     Private Sub PivotReportingTemplateList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ' Set form icon
-            Dim hIcon As IntPtr
             Using bmp As System.Drawing.Bitmap = CType(ObjectImageManager.LoadObjectImage(GetType(PivotReportingTemplate).Name), System.Drawing.Bitmap)
-                hIcon = bmp.GetHicon
-            End Using
-            Using tmpIcon = System.Drawing.Icon.FromHandle(hIcon)
-                Me.Icon = CType(tmpIcon.Clone(), System.Drawing.Icon)
+                Me.Icon = ObjectImageManager.IconFromBitmap(bmp)
             End Using
             If PivotReport.FormIcon IsNot Nothing Then
                 Me.Icon = PivotReport.FormIcon
             End If
-            ' Last, so a failing DestroyIcon (no user32 on Mono) skips nothing above.
-            DestroyIcon(hIcon)
         Catch
         End Try
     End Sub

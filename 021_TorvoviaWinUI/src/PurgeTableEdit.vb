@@ -1,5 +1,4 @@
 Imports System.ComponentModel
-Imports System.Runtime.InteropServices
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
 Imports Torvovia.Interfaces.IObjectEvents.zalbeRexAction
@@ -66,23 +65,12 @@ Partial Public Class PurgeTableEdit
         Try
             ' A missing or unreadable image leaves the default icon.
             Using bmp As Bitmap = CType(ObjectImageManager.LoadObjectImage(GetType(Core.PurgeTable).Name), Bitmap)
-                Dim hIcon As IntPtr = bmp.GetHicon
-                Try
-                    Using tmpIcon As Icon = Icon.FromHandle(hIcon)
-                        Me.Icon = CType(tmpIcon.Clone, Icon)
-                    End Using
-                Finally
-                    DestroyIcon(hIcon)
-                End Try
+                Me.Icon = ObjectImageManager.IconFromBitmap(bmp)
             End Using
         Catch ex As Exception
 
         End Try
     End Sub
-
-    <DllImport("user32.dll")>
-    Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
-    End Function
 
     Private Sub PurgeTableEdit_Shown(sender As Object, e As EventArgs) _
         Handles Me.Shown

@@ -117,10 +117,6 @@ Public Class PurgeTableList
 
 #Region "Form Loading and Closing"
 
-    <System.Runtime.InteropServices.DllImport("user32.dll")>
-    Private Shared Function DestroyIcon(ByVal handle As IntPtr) As Boolean
-    End Function
-
     ''' <summary>
     ''' Sets the PurgeTableList form icon.
     ''' </summary>
@@ -130,14 +126,7 @@ Public Class PurgeTableList
     Private Sub PurgeTableList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ' Any failure to build the icon is ignored and the form keeps its default icon.
-            Dim IconHandle As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.PurgeTable).Name), System.Drawing.Bitmap).GetHicon
-            Try
-                Using TempIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(IconHandle)
-                    Me.Icon = CType(TempIcon.Clone(), System.Drawing.Icon)
-                End Using
-            Finally
-                DestroyIcon(IconHandle)
-            End Try
+            Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.PurgeTable).Name), System.Drawing.Bitmap))
         Catch
         End Try
 

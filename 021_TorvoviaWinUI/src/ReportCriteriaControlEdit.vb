@@ -70,14 +70,7 @@ Partial Public Class ReportCriteriaControlEdit
             ' A missing or unreadable image leaves the default icon. Failures are ignored so the
             ' form still loads.
             Using bmp As System.Drawing.Bitmap = DirectCast(ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.ReportCriteriaControl).Name), System.Drawing.Bitmap)
-                Dim hIcon As IntPtr = bmp.GetHicon()
-                Try
-                    Using tmpIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
-                        Me.Icon = DirectCast(tmpIcon.Clone(), System.Drawing.Icon)
-                    End Using
-                Finally
-                    DestroyIcon(hIcon)
-                End Try
+                Me.Icon = ObjectImageManager.IconFromBitmap(bmp)
             End Using
         Catch
         End Try
@@ -739,8 +732,6 @@ Partial Public Class ReportCriteriaControlEdit
 #Region " Private variables"
 
     Private mListSource As IFormListHelper      ' Optional List-Helper for FK fields.
-
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
 
     ' True if first focus for this form set yet, else false.
     Private mbFirstFocusSet As Boolean

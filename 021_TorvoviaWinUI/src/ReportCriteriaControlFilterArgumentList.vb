@@ -16,8 +16,6 @@ Public Class ReportCriteriaControlFilterArgumentList
     ''' </summary>
     Private mSelectMessageID As Long
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     ''' ----------------------------------------------------------------------------
     ''' <overloads>Overloads Public Sub New()</overloads>
     ''' <summary>
@@ -126,14 +124,7 @@ Public Class ReportCriteriaControlFilterArgumentList
         Try
             Using bitmap As Bitmap = ObjectImageManager.LoadObjectImage(GetType(ReportCriteriaControlFilterArgument).Name)
                 ' Any failure to load the image leaves the form's existing icon in place.
-                Dim hIcon As IntPtr = bitmap.GetHicon
-                Try
-                    Using tempIcon As Drawing.Icon = Drawing.Icon.FromHandle(hIcon)
-                        Me.Icon = DirectCast(tempIcon.Clone(), Drawing.Icon)
-                    End Using
-                Finally
-                    DestroyIcon(hIcon)
-                End Try
+                Me.Icon = ObjectImageManager.IconFromBitmap(bitmap)
             End Using
         Catch
         End Try

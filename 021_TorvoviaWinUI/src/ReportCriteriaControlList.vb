@@ -123,21 +123,12 @@ Public Class ReportCriteriaControlList
         End If
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub ReportCriteriaControlList_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Try
             Using bitmap As Bitmap = ObjectImageManager.LoadObjectImage(GetType(ReportCriteriaControl).Name)
                 ' If the image cannot be loaded or converted, the error is ignored and the current
                 ' icon stays.
-                Dim hIcon As IntPtr = bitmap.GetHicon
-                Try
-                    Using tempIcon As Drawing.Icon = Drawing.Icon.FromHandle(hIcon)
-                        Me.Icon = CType(tempIcon.Clone(), Drawing.Icon)
-                    End Using
-                Finally
-                    DestroyIcon(hIcon)
-                End Try
+                Me.Icon = ObjectImageManager.IconFromBitmap(bitmap)
             End Using
         Catch
         End Try

@@ -89,21 +89,12 @@ Public Class ScheduleLogList
       Me.Close()
    End Sub
 
-   Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
-
    Private Sub ScheduleLogList_Load(sender As Object, e As EventArgs) Handles Me.Load
       ' Load the form icon
       Try
          ' A missing or unloadable image is ignored and the form keeps its default icon.
          Using bmp As Bitmap = CType(ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.ScheduleLog).Name), Bitmap)
-            Dim hIcon As IntPtr = bmp.GetHicon
-            Try
-               Using tempIcon As Drawing.Icon = Drawing.Icon.FromHandle(hIcon)
-                  MyBase.Icon = CType(tempIcon.Clone, Drawing.Icon)
-               End Using
-            Finally
-               DestroyIcon(hIcon)
-            End Try
+            MyBase.Icon = ObjectImageManager.IconFromBitmap(bmp)
          End Using
       Catch
       End Try

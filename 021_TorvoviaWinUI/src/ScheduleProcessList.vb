@@ -1,4 +1,3 @@
-Imports System.Runtime.InteropServices
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
 
@@ -77,21 +76,10 @@ Public Class ScheduleProcessList
     Private Sub ScheduleProcessList_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         Try
             ' A missing or unusable image leaves the default icon, and the form still loads.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(ScheduleProcess).Name), System.Drawing.Bitmap).GetHicon()
-            Try
-                Using tmpIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
-                    Icon = CType(tmpIcon.Clone(), System.Drawing.Icon)
-                End Using
-            Finally
-                DestroyIcon(hIcon)
-            End Try
+            Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(ScheduleProcess).Name), System.Drawing.Bitmap))
         Catch
         End Try
     End Sub
-
-    <DllImport("user32.dll")>
-    Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
-    End Function
 
     Private Sub ScheduleProcessList_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try

@@ -6,8 +6,6 @@ Public Class StatisticBaseFilterList
 
     Private mSelectMessageID As Long
 
-    Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
-
     Public Sub New()
         Me.New(BaseBusinessClass.SysArgsCommon)
     End Sub
@@ -74,12 +72,7 @@ Public Class StatisticBaseFilterList
         ' If loading the icon fails, the form keeps its default icon.
         Try
             'Set the Icon
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.StatisticBaseFilter).Name), System.Drawing.Bitmap).GetHicon
-            Try
-                Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone, System.Drawing.Icon)
-            Finally
-                DestroyIcon(hIcon)
-            End Try
+            Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.StatisticBaseFilter).Name), System.Drawing.Bitmap))
         Catch AnyErr As Exception
             'Ignore Error
         End Try

@@ -6,8 +6,6 @@ Public Class StatisticCanvasLayoutList
 
 #Region " Class Variables "
     Private mSelectMessageID As Long
-
-    Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
 #End Region
 
 
@@ -84,14 +82,7 @@ Public Class StatisticCanvasLayoutList
         Try
             ' A missing or unloadable image is ignored and the form keeps its default icon.
             Using bmp As Bitmap = CType(ObjectImageManager.LoadObjectImage(GetType(StatisticCanvasLayout).Name), Bitmap)
-                Dim hIcon As IntPtr = bmp.GetHicon
-                Try
-                    Using tmpIcon As Icon = Icon.FromHandle(hIcon)
-                        Me.Icon = CType(tmpIcon.Clone(), Icon)
-                    End Using
-                Finally
-                    DestroyIcon(hIcon)
-                End Try
+                Me.Icon = ObjectImageManager.IconFromBitmap(bmp)
             End Using
         Catch ex As Exception
         End Try

@@ -74,20 +74,11 @@ Public Class StatisticEdit
         End Try
     End Sub
 
-    <System.Runtime.InteropServices.DllImport("user32.dll")>
-    Private Shared Function DestroyIcon(hIcon As IntPtr) As Boolean
-    End Function
-
     Private Sub StatisticEdit_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
             ' The icon comes from the Statistic object image. Any failure keeps the designer icon.
             Using bmp As Bitmap = CType(ObjectImageManager.LoadObjectImage(GetType(Torvovia.Core.Statistic).Name), Bitmap)
-                Dim hIcon As IntPtr = bmp.GetHicon
-                Try
-                    Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), System.Drawing.Icon)
-                Finally
-                    DestroyIcon(hIcon)
-                End Try
+                Me.Icon = ObjectImageManager.IconFromBitmap(bmp)
             End Using
         Catch
         End Try

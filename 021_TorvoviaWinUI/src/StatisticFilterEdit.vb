@@ -47,19 +47,11 @@ Public Class StatisticFilterEdit
         Try
             ' If the icon cannot be loaded, the default icon is kept.
             Using bmp As Bitmap = DirectCast(ObjectImageManager.LoadObjectImage(GetType(StatisticFilter).Name), Bitmap)
-                Dim hIcon As IntPtr = bmp.GetHicon()
-                Using tmpIcon As Icon = Icon.FromHandle(hIcon)
-                    Me.Icon = DirectCast(tmpIcon.Clone(), Icon)
-                End Using
-                DestroyIcon(hIcon)
+                Me.Icon = ObjectImageManager.IconFromBitmap(bmp)
             End Using
         Catch
         End Try
     End Sub
-
-    <System.Runtime.InteropServices.DllImport("user32.dll")>
-    Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
-    End Function
 
     Private Sub StatisticFilterEdit_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Try

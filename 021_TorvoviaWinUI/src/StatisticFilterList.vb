@@ -7,8 +7,6 @@ Public Class StatisticFilterList
     ''' </summary>
     Private mSelectMessageID As Long
 
-    Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
-
     Public Sub New()
         ' Falls back to the shared SysArgsCommon arguments.
         MyClass.New(Core.BaseBusinessClass.SysArgsCommon)
@@ -79,14 +77,7 @@ Public Class StatisticFilterList
         Try
             ' A failed icon load is ignored and the default icon stays.
             Using bmp As Bitmap = CType(WinUI.ObjectImageManager.LoadObjectImage(GetType(Core.StatisticFilter).Name), Bitmap)
-                Dim hIcon As IntPtr = bmp.GetHicon
-                Try
-                    Using tmpIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
-                        Me.Icon = CType(tmpIcon.Clone, System.Drawing.Icon)
-                    End Using
-                Finally
-                    DestroyIcon(hIcon)
-                End Try
+                Me.Icon = WinUI.ObjectImageManager.IconFromBitmap(bmp)
             End Using
         Catch
         End Try

@@ -81,18 +81,11 @@ Public Class StatisticList
     Private Sub StatisticList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             Using bmp As Bitmap = CType(WinUI.ObjectImageManager.LoadObjectImage(GetType(Core.Statistic).Name), Bitmap)
-                Dim hIcon As IntPtr = bmp.GetHicon
-                Try
-                    Me.Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone, System.Drawing.Icon)
-                Finally
-                    DestroyIcon(hIcon)
-                End Try
+                Me.Icon = WinUI.ObjectImageManager.IconFromBitmap(bmp)
             End Using
         Catch
         End Try
     End Sub
-
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
 
     Private Sub StatisticList_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try

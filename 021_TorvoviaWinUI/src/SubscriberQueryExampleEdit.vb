@@ -21,8 +21,6 @@ Public Class SubscriberQueryExampleEdit
     Private mdteCreatedDateTime As DateTime
     Private mwConcurTimeStamp() As Byte
 
-    Private Declare Auto Function DestroyIcon Lib "user32.dll" (hIcon As IntPtr) As Boolean
-
     Private Sub SubscriberQueryExampleEdit_AddButtonClicked(ByRef cancel As Boolean) Handles Me.AddButtonClicked
         AddNew()
     End Sub
@@ -67,14 +65,7 @@ Public Class SubscriberQueryExampleEdit
         Try
             ' If the icon cannot be loaded, the form keeps its default icon.
             Using bmp As Bitmap = CType(ObjectImageManager.LoadObjectImage(GetType(SubscriberQueryExample).Name), Bitmap)
-                Dim hIcon As IntPtr = bmp.GetHicon
-                Try
-                    Using tmpIcon As Drawing.Icon = Drawing.Icon.FromHandle(hIcon)
-                        Me.Icon = CType(tmpIcon.Clone, Drawing.Icon)
-                    End Using
-                Finally
-                    DestroyIcon(hIcon)
-                End Try
+                Me.Icon = ObjectImageManager.IconFromBitmap(bmp)
             End Using
         Catch
         End Try

@@ -1,4 +1,3 @@
-Imports System.Runtime.InteropServices
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
 
@@ -92,21 +91,11 @@ Public Class SubscriberQueryExampleList
         Try
             ' If the icon fails to load, the form keeps its default icon.
             Dim bitmap = CType(Torvovia.WinUI.ObjectImageManager.LoadObjectImage(GetType(SubscriberQueryExample).Name), Bitmap)
-            Dim hIcon As IntPtr = bitmap.GetHicon
-            Try
-                Using tmpIcon As Icon = Icon.FromHandle(hIcon)
-                    Me.Icon = CType(tmpIcon.Clone(), Icon)
-                End Using
-            Finally
-                DestroyIcon(hIcon)
-            End Try
+            Me.Icon = Torvovia.WinUI.ObjectImageManager.IconFromBitmap(bitmap)
         Catch
         End Try
 
     End Sub
-
-    <DllImport("user32.dll")> Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
-    End Function
 
     Private Sub SubscriberQueryExampleList_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Try

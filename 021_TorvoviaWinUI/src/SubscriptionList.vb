@@ -7,8 +7,6 @@ Public Class SubscriptionList
 
     Dim mSelectMessageID As Long
 
-    Private Declare Auto Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Public Sub New()
         ' Uses the shared arguments, so this throws if SysArgsCommon is Nothing.
         Me.New(Torvovia.Core.BaseBusinessClass.SysArgsCommon)
@@ -94,14 +92,7 @@ Public Class SubscriptionList
         Try
             ' A missing or unconvertible image leaves the default icon.
             Using bmp As Bitmap = CType(ObjectImageManager.LoadObjectImage(GetType(Subscription).Name), Bitmap)
-                Dim hIcon As IntPtr = bmp.GetHicon
-                Try
-                    Using tmpIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
-                        Me.Icon = CType(tmpIcon.Clone(), System.Drawing.Icon)
-                    End Using
-                Finally
-                    DestroyIcon(hIcon)
-                End Try
+                Me.Icon = ObjectImageManager.IconFromBitmap(bmp)
             End Using
         Catch
             'Ignore Errors

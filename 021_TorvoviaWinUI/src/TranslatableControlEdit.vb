@@ -57,23 +57,12 @@ Partial Public Class TranslatableControlEdit
         Try
             ' If the image cannot be loaded or converted, the form keeps its default icon.
             Using bmp As System.Drawing.Bitmap = CType(ObjectImageManager.LoadObjectImage(GetType(Core.TranslatableControl).Name), System.Drawing.Bitmap)
-                Dim hIcon As IntPtr = bmp.GetHicon()
-                Try
-                    Using tmpIcon As Icon = Icon.FromHandle(hIcon)
-                        Me.Icon = CType(tmpIcon.Clone(), Icon)
-                    End Using
-                Finally
-                    DestroyIcon(hIcon)
-                End Try
+                Me.Icon = ObjectImageManager.IconFromBitmap(bmp)
             End Using
         Catch ex As Exception
             ' ignore
         End Try
     End Sub
-
-    <System.Runtime.InteropServices.DllImport("user32.dll")>
-    Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
-    End Function
 
     Private Sub TranslatableControlEdit_IdChanged(ByVal value As Object) _
         Handles Me.IdChanged

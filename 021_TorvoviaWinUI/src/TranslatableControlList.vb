@@ -86,19 +86,12 @@ Public Class TranslatableControlList
 
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub TranslatableControlList_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
 
         Try
 
             ' Any failure to load the icon is ignored and the window keeps its default icon.
-            Dim hIcon As IntPtr = CType(ObjectImageManager.LoadObjectImage(GetType(TranslatableControl).Name), Bitmap).GetHicon
-            Try
-                Me.Icon = CType(Drawing.Icon.FromHandle(hIcon).Clone(), Drawing.Icon)
-            Finally
-                DestroyIcon(hIcon)
-            End Try
+            Me.Icon = ObjectImageManager.IconFromBitmap(CType(ObjectImageManager.LoadObjectImage(GetType(TranslatableControl).Name), Bitmap))
 
         Catch
 

@@ -9,8 +9,6 @@ Imports System.ComponentModel.DataAnnotations
 Public Class TranslationTextList
     Inherits Torvovia.WinUI.BaseForms.BaseListForm
 
-    Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
-
     ''' <summary>
     ''' Falls back to the shared common system arguments.
     ''' </summary>
@@ -103,14 +101,7 @@ Public Class TranslationTextList
         Try
             ' A missing or unloadable image is ignored, and the form keeps its default icon.
             Using bmp As System.Drawing.Bitmap = CType(ObjectImageManager.LoadObjectImage(GetType(Core.TranslationText).Name), System.Drawing.Bitmap)
-                Dim hIcon As IntPtr = bmp.GetHicon()
-                Try
-                    Using tmpIcon As System.Drawing.Icon = System.Drawing.Icon.FromHandle(hIcon)
-                        Me.Icon = CType(tmpIcon.Clone(), System.Drawing.Icon)
-                    End Using
-                Finally
-                    DestroyIcon(hIcon)
-                End Try
+                Me.Icon = ObjectImageManager.IconFromBitmap(bmp)
             End Using
         Catch
         End Try

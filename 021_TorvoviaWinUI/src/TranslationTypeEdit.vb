@@ -50,21 +50,12 @@ Public Class TranslationTypeEdit : Inherits BaseForms.BaseEditForm
         End Try
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     'This event is used to set the form icon
     Private Sub TranslationTypeEdit_Load(sender As Object, e As System.EventArgs) Handles Me.Load
         Try
             ' If the icon cannot be built, the error is ignored and the designer icon stays.
             Using bmp As Drawing.Bitmap = DirectCast(ObjectImageManager.LoadObjectImage(GetType(Core.TranslationType).Name), Drawing.Bitmap)
-                Dim hIcon As IntPtr = bmp.GetHicon
-                Try
-                    Using tempIcon As Drawing.Icon = Drawing.Icon.FromHandle(hIcon)
-                        Me.Icon = DirectCast(tempIcon.Clone(), Drawing.Icon)
-                    End Using
-                Finally
-                    DestroyIcon(hIcon)
-                End Try
+                Me.Icon = ObjectImageManager.IconFromBitmap(bmp)
             End Using
         Catch
         End Try

@@ -98,21 +98,12 @@ Public Class TranslationTypeList
         MyBase.Close()
     End Sub
 
-    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
-
     Private Sub TranslationTypeList_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' Any failure loading the image keeps the existing icon and does not stop the form from
         ' loading.
         Try
             Using bmp As Bitmap = CType(ObjectImageManager.LoadObjectImage(GetType(TranslationType).Name), Bitmap)
-                Dim hIcon As IntPtr = bmp.GetHicon()
-                Try
-                    Using tmpIcon As Drawing.Icon = Drawing.Icon.FromHandle(hIcon)
-                        Icon = CType(tmpIcon.Clone(), Drawing.Icon)
-                    End Using
-                Finally
-                    DestroyIcon(hIcon)
-                End Try
+                Icon = ObjectImageManager.IconFromBitmap(bmp)
             End Using
         Catch
         End Try

@@ -491,9 +491,13 @@ Public Class DowntimeReasonToLabourRole
             Dim checkedValue As Integer = CInt(checkedValues(intCtr))
             With filterArgs
                 .ClearFilterParameters()
+                .DowntimeReasonId("=") = UserId
+                .LabourRoleId("=") = checkedValue
             End With
             If RecordExists(filterArgs) = False Then 'Add this record
                 Me.AddNew()
+                Me.DowntimeReasonId = UserId
+                Me.LabourRoleId = checkedValue
                 Dim sr As IMethodResult = Me.SaveRecord(False)
                 If sr.Result <> IMethodResult.MethodResultStatus.Success Then
                     Return sr
@@ -505,6 +509,8 @@ Public Class DowntimeReasonToLabourRole
             Dim uncheckedValue As Integer = CInt(UnCheckedValues(intCtr))
             With filterArgs
                 .ClearFilterParameters()
+                .DowntimeReasonId("=") = UserId
+                .LabourRoleId("=") = uncheckedValue
             End With
             If RecordExists(filterArgs) = True Then 'delete this record
                 Me.EnforceDelete = True

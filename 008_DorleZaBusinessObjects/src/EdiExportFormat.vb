@@ -607,6 +607,7 @@ Public Class EdiExportFormat
 						intValue = CInt(unCheckedValues(index))
 
 						.ClearFilterParameters()
+						.Id("=") = intValue
 						If Not (Me.RecordExists(args)) Then Continue For
 
 						Me.EnforceDelete = True

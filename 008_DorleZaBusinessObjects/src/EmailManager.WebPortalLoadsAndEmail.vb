@@ -462,6 +462,6 @@ Public Class WebPortalEmailManager
     End Sub
 
     Private Sub CallbackComplete(ByVal ar As IAsyncResult)
-        _asyncResult.AsyncWaitHandle.Close()
+        ar.AsyncWaitHandle.Close()
     End Sub
 End Class

@@ -142,7 +142,7 @@ Public Class EmailManager
                     Throw New ApplicationException(result.ErrorMessage)
                 End If
             Else
-                Dim smtpClient = GetSmtpClientFromSettings()
+                Using smtpClient = GetSmtpClientFromSettings()
                 Try
                     smtpClient.Send(_mail)
                     ' Success is written to the same log file, but only when error logging is on.
@@ -151,6 +151,7 @@ Public Class EmailManager
                     LogErrorToFile(String.Format("Email Send: {0}", ex.Message))
                     Throw ex
                 End Try
+                End Using
             End If
         Catch ex As Exception
             Throw

@@ -2176,22 +2176,22 @@ Public Class Entity
         ' returned are then customer-5 addresses with no facility (the exact match and the
         ' third branch), plus addresses with both set to -1 (the second branch). The first
         ' branch adds nothing here, because @SourceFacilityId is also -1. Every branch repeats
-        ' the deleted-date, entity and address-type conditions, because OR would otherwise let
-        ' rows of other entities through.
+        ' the deleted-date and entity conditions, plus the address-type condition when one is
+        ' set, because OR would otherwise let rows of other entities through.
         WhereClause = WhereClause & vbCrLf & "OR" & vbCrLf & _
             "([dbo].[EntityAddress].[DeletedDate] >= @DeletedDate" & vbCrLf & _
             String.Format("AND [dbo].[EntityAddress].[EntityId] = @EntityId") & vbCrLf & _
-            String.Format("AND [dbo].[EntityAddress].[EntityAddressTypeId] = @EntityAddressTypeId") & vbCrLf & _
+            If(defaultDespatchAddressType > 0, "AND [dbo].[EntityAddress].[EntityAddressTypeId] = @EntityAddressTypeId", "") & vbCrLf & _
             "AND EntityAddress.SourceFacilityId = @SourceFacilityId" & vbCrLf & _
             "AND EntityAddress.CustomerId = -1)" & vbCrLf & vbCrLf & "OR" & vbCrLf & _
             "([dbo].[EntityAddress].[DeletedDate] >= @DeletedDate" & vbCrLf & _
             String.Format("AND [dbo].[EntityAddress].[EntityId] = @EntityId") & vbCrLf & _
-            String.Format("AND [dbo].[EntityAddress].[EntityAddressTypeId] = @EntityAddressTypeId") & vbCrLf & _
+            If(defaultDespatchAddressType > 0, "AND [dbo].[EntityAddress].[EntityAddressTypeId] = @EntityAddressTypeId", "") & vbCrLf & _
             "AND EntityAddress.SourceFacilityId = -1" & vbCrLf & _
             "AND EntityAddress.CustomerId = -1)" & vbCrLf & vbCrLf & "OR" & vbCrLf & _
             "([dbo].[EntityAddress].[DeletedDate] >= @DeletedDate" & vbCrLf & _
             String.Format("AND [dbo].[EntityAddress].[EntityId] = @EntityId") & vbCrLf & _
-            String.Format("AND [dbo].[EntityAddress].[EntityAddressTypeId] = @EntityAddressTypeId") & vbCrLf & _
+            If(defaultDespatchAddressType > 0, "AND [dbo].[EntityAddress].[EntityAddressTypeId] = @EntityAddressTypeId", "") & vbCrLf & _
             "AND EntityAddress.SourceFacilityId = -1" & vbCrLf & _
             "AND EntityAddress.CustomerId = @CustomerId)" & vbCrLf
 
@@ -2276,17 +2276,17 @@ Public Class Entity
         WhereClause = WhereClause & vbCrLf & "OR" & vbCrLf & _
             "([dbo].[EntityAddress].[DeletedDate] >= @DeletedDate" & vbCrLf & _
             String.Format("AND [dbo].[EntityAddress].[EntityId] = @EntityId") & vbCrLf & _
-            String.Format("AND [dbo].[EntityAddress].[EntityAddressTypeId] = @EntityAddressTypeId") & vbCrLf & _
+            If(defaultDespatchAddressType > 0, "AND [dbo].[EntityAddress].[EntityAddressTypeId] = @EntityAddressTypeId", "") & vbCrLf & _
             "AND EntityAddress.SourceFacilityId = @SourceFacilityId" & vbCrLf & _
             "AND EntityAddress.CustomerId = -1)" & vbCrLf & vbCrLf & "OR" & vbCrLf & _
             "([dbo].[EntityAddress].[DeletedDate] >= @DeletedDate" & vbCrLf & _
             String.Format("AND [dbo].[EntityAddress].[EntityId] = @EntityId") & vbCrLf & _
-            String.Format("AND [dbo].[EntityAddress].[EntityAddressTypeId] = @EntityAddressTypeId") & vbCrLf & _
+            If(defaultDespatchAddressType > 0, "AND [dbo].[EntityAddress].[EntityAddressTypeId] = @EntityAddressTypeId", "") & vbCrLf & _
             "AND EntityAddress.SourceFacilityId = -1" & vbCrLf & _
             "AND EntityAddress.CustomerId = -1)" & vbCrLf & vbCrLf & "OR" & vbCrLf & _
             "([dbo].[EntityAddress].[DeletedDate] >= @DeletedDate" & vbCrLf & _
             String.Format("AND [dbo].[EntityAddress].[EntityId] = @EntityId") & vbCrLf & _
-            String.Format("AND [dbo].[EntityAddress].[EntityAddressTypeId] = @EntityAddressTypeId") & vbCrLf & _
+            If(defaultDespatchAddressType > 0, "AND [dbo].[EntityAddress].[EntityAddressTypeId] = @EntityAddressTypeId", "") & vbCrLf & _
             "AND EntityAddress.SourceFacilityId = -1" & vbCrLf & _
             "AND EntityAddress.CustomerId = @CustomerId)" & vbCrLf
 

@@ -694,11 +694,11 @@ Public Class EntityAddressExchangeMaterial
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         Dim result As New List(Of IValidateRecordResult)
 
-        If EntityAddressId = 0 Then
+        If EntityAddressId = 0 OrElse EntityAddressId = -1 Then
             result.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Entity Address must be specified."))
         End If
 
-        If PackagingMaterialId = 0 Then
+        If PackagingMaterialId = 0 OrElse PackagingMaterialId = -1 Then
             result.Add(New ValidateRecordResult("PackagingMaterialId", "Packaging Material must be specified."))
         End If
 

@@ -886,7 +886,7 @@ Public Class EntityDocumentEmailAddress : Inherits Torvovia.Core.BaseBusinessCla
 	Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
 		Dim result As New List(Of IValidateRecordResult)
 
-           If EntityId = 0 Then
+           If EntityId <= 0 Then
                result.Add(New ValidateRecordResult(FieldNames.EntityId, "Entity must be specified."))
            End If
            If DespatchDocumentId = 0 Then

@@ -136,6 +136,7 @@ Public Class ExchequerExport
             End If
 
             WriteExportFile(lstOutput, strFileName)
+            SetDespatchExported(despatchIDs)
 
         Catch ex As NoDataException
             Throw New NoDataException(ex.Message)
@@ -190,6 +191,7 @@ Public Class ExchequerExport
                                     drLine("Product"), CDec(drLine("Quantity")).ToString("f3"), CDec(drLine("Rate")).ToString("f3"), CDec(drLine("Total")).ToString("f3"), nlineVat.ToString("f3"), (CDec(drLine("Total")) + nlineVat).ToString("f3")))
                         Next
                     End If
+                    despatchIDs.Add(CInt(dRow("CreditNoteID")))
                 End If
 
             Next
@@ -199,6 +201,7 @@ Public Class ExchequerExport
             End If
 
             WriteExportFile(lstOutput, strFileName)
+            SetCreditsExported(despatchIDs)
 
         Catch ex As NoDataException
             Throw New NoDataException(ex.Message)
@@ -237,7 +240,7 @@ Public Class ExchequerExport
                         dTotal = CDec(dtLines.Compute("Sum(Total)", ""))
                         ' Contract line GST is read as stored, so no rate lookup is made for these
                         ' invoices.
-                        dGST = CDec(dtLines.Compute("Sum(GST)", ""))
+                        If Not IsDBNull(dtLines.Compute("Sum(GST)", "")) Then dGST = CDec(dtLines.Compute("Sum(GST)", ""))
                     End If
 
                     ' The contract header has no order, GL or PO fields, only ref, date, account,
@@ -451,7 +454,7 @@ Public Class ExchequerExport
                 strIDs &= nDespatchId.ToString
             Next
 
-            Dim strSQL As String = String.Format("UPDATE CreditNote Set Exported = 1 WHERE DespatchID In ({0})", strIDs)
+            Dim strSQL As String = String.Format("UPDATE CreditNote Set Exported = 1 WHERE CreditNoteID In ({0})", strIDs)
             Data.ExecuteNonQuery(mSysArgs, mDbTransaction, strSQL)
         Catch ex As Exception
 

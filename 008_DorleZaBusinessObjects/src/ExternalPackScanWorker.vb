@@ -8,6 +8,7 @@ Imports Torvovia.Interfaces
 Public Class ExternalPackScanWorker
 
   Private _stopPolling As Boolean
+  Private _pollThread As Threading.Thread
 
   Dim _sysArgs As ISystemArguments
 
@@ -78,10 +79,11 @@ Public Class ExternalPackScanWorker
     SetPalletStatus(9)
     SetTippedPackrun(packrunId)
 
+    Dim thread As New Threading.Thread(AddressOf PollPackScans)
+    _pollThread = thread
     _stopPolling = False
     ' The thread checks _stopPolling once per pass, so after StopPolling the current batch still
     ' finishes.
-    Dim thread As New Threading.Thread(AddressOf PollPackScans)
     thread.Start(palletNumber)
   End Sub
 
@@ -99,7 +101,7 @@ Public Class ExternalPackScanWorker
     pallet.OpenRecordByPalletNumber(palletNumber)
     Dim packs = pallet.Packs
 
-    Do While Not _stopPolling
+    Do While Not _stopPolling AndAlso Threading.Thread.CurrentThread Is _pollThread
       'Get all unprocessed scan externalpackscan records from the Datalink.Externalpackscan table
       Dim unprocessedScans As IEnumerable(Of ExternalPackScan)
       If _useAlternateConnection Then
@@ -111,12 +113,21 @@ Public Class ExternalPackScanWorker
       For Each scannedPack In unprocessedScans
         'flag Datalink record as Processed
         If _useAlternateConnection Then
-          scannedPack.SetProcessed(_alternateConnectionString)
+          Try
+            scannedPack.SetProcessed(_alternateConnectionString)
+          Catch ex As Exception
+            RaiseEvent ExternalPackScanError(scannedPack.PackNumber, "Unable to flag scan as processed: " & ex.Message, Now)
+            Continue For
+          End Try
         Else
           With scannedPack
             .Processed = True
             result = .SaveRecord()
           End With
+          If result.Result <> IMethodResult.MethodResultStatus.Success Then
+            RaiseEvent ExternalPackScanError(scannedPack.PackNumber, "Unable to flag scan as processed: " & result.ErrorMessage, Now)
+            Continue For
+          End If
         End If
 
         'if pack is assigned to current pallet

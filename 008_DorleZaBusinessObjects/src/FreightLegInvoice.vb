@@ -304,9 +304,10 @@ Public Class FreightLegInvoice
 
 		Dim transaction As System.Data.Common.DbTransaction = Nothing
 		Dim result As IMethodResult = Nothing
+		Dim cn As System.Data.Common.DbConnection = Nothing
 		Try
 
-			Dim cn As System.Data.Common.DbConnection = mSysArgs.Db.CreateConnection()
+			cn = mSysArgs.Db.CreateConnection()
 			cn.Open()
 			transaction = cn.BeginTransaction()
 			' This object now uses the new transaction, so GetNextInvoiceNumber counts inside it
@@ -318,7 +319,8 @@ Public Class FreightLegInvoice
 
 
 			Dim tx As New TransportCompany(Me.mSysArgs, transaction)
-			tx.OpenRecord(transportCompanyId)
+			result = tx.OpenRecord(transportCompanyId)
+			If result.Result <> IMethodResult.MethodResultStatus.METHODRESULT_SUCCESS Then Throw New ApplicationException(result.ErrorMessage)
 
 
 			Dim nextInvoiceNum As Integer = GetNextInvoiceNumber(transportCompanyId, Now.StartOfDay)
@@ -384,7 +386,16 @@ Public Class FreightLegInvoice
 		Catch ex As Exception
 			errmsg = ex.Message
 			Me.mSysArgs.ObjectEvents.CacheDrop()
+			If transaction IsNot Nothing Then
+				Try
+					transaction.Rollback()
+				Catch
+				End Try
+			End If
 			Return Nothing
+		Finally
+			If transaction IsNot Nothing Then transaction.Dispose()
+			If cn IsNot Nothing Then cn.Dispose()
 		End Try
 
 	End Function

@@ -1077,11 +1077,11 @@ Public Class GrowerPaymentDeductionLine
 					Dim rResult As IMethodResult
 					rResult = Me.OpenRecord(value)
 
-					If (Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction)) And (Not Me.EnforceDelete) Then
-						Return New MethodResult(IMethodResult.MethodResultStatus.Success)
-					End If
 					If rResult.Result <> IMethodResult.MethodResultStatus.Success Then
 						Return rResult
+					End If
+					If (Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction)) And (Not Me.EnforceDelete) Then
+						Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 					End If
 
 					' Warnings are ignored here because the caller's ignoreWarnings was
@@ -1876,7 +1876,7 @@ Public Class GrowerPaymentDeductionLine
 		If Me.DeductionTypeId = 0 Then
 			errors.Add(New ValidateRecordResult("DeductionTypeID", "Deduction Type must be specified."))
 		End If
-		If Me.ProductId = 0 Then
+		If Me.ProductId = 0 OrElse Me.ProductId = -1 Then
 			errors.Add(New ValidateRecordResult("ProductID", "Product must be specified."))
 		End If
 		Return errors

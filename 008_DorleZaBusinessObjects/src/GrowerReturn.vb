@@ -1429,11 +1429,11 @@ Imports Torvovia.Core
     Public Overrides Function ValidateRecord() As System.Collections.Generic.List(Of Torvovia.Interfaces.IValidateRecordResult)
         Dim errors As New List(Of Torvovia.Interfaces.IValidateRecordResult)
 
-        If Me.OrderId = 0 Then
+        If Me.OrderId <= 0 Then
             errors.Add(New Torvovia.Core.ValidateRecordResult(GrowerReturn.FieldNames.OrderId, "Order must be specified."))
         End If
 
-        If Me.OrderLineId = 0 Then
+        If Me.OrderLineId <= 0 Then
             errors.Add(New Torvovia.Core.ValidateRecordResult(GrowerReturn.FieldNames.OrderLineId, "Order Line must be specified."))
         End If
 
@@ -1449,7 +1449,7 @@ Imports Torvovia.Core
             errors.Add(New Torvovia.Core.ValidateRecordResult(GrowerReturn.FieldNames.PaymentDate, "Payment Date must be specified."))
         End If
 
-        If Me.SupplierId = 0 Then
+        If Me.SupplierId <= 0 Then
             errors.Add(New Torvovia.Core.ValidateRecordResult(GrowerReturn.FieldNames.SupplierId, "Supplier must be specified."))
         End If
 

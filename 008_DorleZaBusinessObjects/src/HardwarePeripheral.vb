@@ -904,9 +904,9 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             ' A DeletedDate earlier than the server date marks a record as already
             ' soft-deleted. Deleting it again returns Pass without any change unless
             ' EnforceDelete is set.
-            If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
-
             If result.Result <> IMethodResult.MethodResultStatus.Pass Then Return result
+
+            If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
 
             'Determine if the record can be deleted
             result = DeleteRecordOK(value, True)    'Clients of the function cannot ignore warnings when deleting a single record through the DL as this is the only called available.  The DeleteRecords ignore warnings as then the calling code should have decided

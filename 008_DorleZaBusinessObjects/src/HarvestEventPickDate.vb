@@ -393,17 +393,22 @@ Public Class HarvestEventPickDate
                     dtStartDate = Me.PickDateStart
                     dtEndDate = Me.PickDateEnd
                     GetMaxPickDateRange(dtStartDate, dtEndDate)
+                    Dim eventResult As IMethodResult
                     With Me.HarvestEvent
                         .PickDateStart = dtStartDate
                         .PickDateEnd = dtEndDate
-                        .SaveRecord()
+                        eventResult = .SaveRecord()
                     End With
                     ' OldId must follow the stored key. CreateUpdateDbCommand and
                     ' IsTimeStampCurrent both target OldId, so leaving it at 0 after an insert
                     ' would make the next update match no row.
                     OldId = ID
                     mbIsNew = False
-                    result.Result = IMethodResult.MethodResultStatus.Success
+                    If (eventResult.Result <> IMethodResult.MethodResultStatus.Success) Then
+                        result = eventResult
+                    Else
+                        result.Result = IMethodResult.MethodResultStatus.Success
+                    End If
                 Catch ex As Exception
                     result = New MethodResult("Error Saving Harvest Event Pick Date", ex)
                 End Try
@@ -453,6 +458,7 @@ Public Class HarvestEventPickDate
                         For i As Integer = 0 To unCheckedValues.Length - 1
                             Dim unCheckedValue As Integer = CInt(unCheckedValues(i))
                             .ClearFilterParameters()
+                            .Id("=") = unCheckedValue
                             ' Possible user defined code in here
                             If (RecordExists(lArgs)) Then
                                 ' Possible user defined code
@@ -556,7 +562,7 @@ Public Class HarvestEventPickDate
     ''' <returns>ErrorHelp collection of errors</returns>
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         Dim errors As New List(Of IValidateRecordResult)
-        If (Me.HarvestEventId = 0) Then
+        If (Me.HarvestEventId = 0 OrElse Me.HarvestEventId = -1) Then
             errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Harvest Event must be specified."))
         End If
         If (Me.PickDateStart = Constants.EmptyDateValue) Then
@@ -689,7 +695,10 @@ Public Class HarvestEventPickDate
                                 End If
                                 .PickDateStart = dtStartDate
                                 .PickDateEnd = dtEndDate
-                                .SaveRecord()
+                                Dim eventResult As IMethodResult = .SaveRecord()
+                                If (eventResult.Result <> IMethodResult.MethodResultStatus.Success) Then
+                                    Return (eventResult)
+                                End If
                             End With
 
                             Return (New MethodResult(IMethodResult.MethodResultStatus.Success))
@@ -1198,7 +1207,7 @@ Public Class HarvestEventPickDate
             ' March period, 4–8 March matches the first clause, 1–10 March matches the third,
             ' and 6–8 March matches none. The row's own id is excluded, so re-saving an
             ' unchanged period does not clash with itself.
-            strSQLString = "SELECT COUNT(*) FROM HarvestEventPickDate WHERE HarvestEventId = @HarvestEventId AND ((PickDateStart <= @StartDate AND PickDateEnd >= @StartDate) OR (PickDateEnd >= @EndDate AND PickDateStart <= @EndDate) OR (PickDateStart >= @StartDate AND PickDateEnd <= @EndDate)) AND HarvestEventPickDateId <> @HarvestEventPickDateId"
+            strSQLString = "SELECT COUNT(*) FROM HarvestEventPickDate WHERE HarvestEventId = @HarvestEventId AND ((PickDateStart <= @StartDate AND PickDateEnd >= @StartDate) OR (PickDateEnd >= @EndDate AND PickDateStart <= @EndDate) OR (PickDateStart >= @StartDate AND PickDateEnd <= @EndDate)) AND HarvestEventPickDateId <> @HarvestEventPickDateId AND DeletedDate >= @ServerDate"
 
             Dim listOfFilterParameters As New List(Of Torvovia.Interfaces.IFilterParameter)
             listOfFilterParameters.Add(New FilterParameter(DISPLAY_FIELDNAME, DbType.Int32, HarvestEventId))
@@ -1207,6 +1216,7 @@ Public Class HarvestEventPickDate
             ' CInt(ID) is 0 for an unsaved record, because new rows default to 0 and the ID
             ' getter maps DBNull to 0.
             listOfFilterParameters.Add(New FilterParameter("HarvestEventPickDateId", DbType.Int32, CInt(ID)))
+            listOfFilterParameters.Add(New FilterParameter("ServerDate", DbType.DateTime, mSysArgs.GetServerDate(mDbTransaction)))
 
             Using lCmd As DbCommand = Data.CreateCommand(mSysArgs, mDbTransaction, listOfFilterParameters, strSQLString, "", "")
                 Return (Data.ExecuteScalar(Of Integer)(mSysArgs, mDbTransaction, lCmd, 0) = 0)

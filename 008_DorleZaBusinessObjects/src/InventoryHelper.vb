@@ -115,14 +115,14 @@ Public Class InventoryHelper
 	                    ELSE {CInt(PackStatus.PackStatusIndex.Instore)}
 	                END)
                     FROM Pack p
-                    LEFT OUTER JOIN DespatchAllocatePack ON DespatchAllocatePack.PackId = p.PackId
+                    LEFT OUTER JOIN DespatchAllocatePack ON DespatchAllocatePack.PackId = p.PackId AND DespatchAllocatePack.DeletedDate > GETDATE()
                 "
 				Dim argList As New FilterArguments
 				argList.FilterParameters.Add(New FilterParameter("p", "PackID", DbType.Int32, batch.ToList, "IN"))
 
 				' Only allocation rows whose DeletedDate is later than the server's current time
-				' satisfy this condition.
-				Dim sqlWhere As String = Data.CreateWhereFromArrayList(argList) & " AND DespatchAllocatePack.DeletedDate > GETDATE()"
+				' are joined above.
+				Dim sqlWhere As String = Data.CreateWhereFromArrayList(argList)
 				Using cmd As DbCommand = Data.CreateCommand(sysArgs, dbTrans, argList, sql, sqlWhere)
 					Data.ExecuteNonQuery(sysArgs, dbTrans, cmd)
 				End Using
@@ -530,7 +530,7 @@ Public Class InventoryHelper
 				Group By SupplierModuleCode = r.NzStr("SupplierModuleCode") Into pGroup = Group
 				Dim row = grSupp.pGroup.First
 				' Create PlantingID and batchID
-				Dim countPackNums = grSupp.pGroup.Count(Function(gr) gr.NzStr("PackNumber"))
+				Dim countPackNums = grSupp.pGroup.Count()
 
 				Dim startDate = row.Nz("PlantingStartDate", EmptyDateValue)
 				Dim endDate = row.Nz("PlantingEndDate", EmptyDateValue)
@@ -546,10 +546,11 @@ Public Class InventoryHelper
 				                                          startDate, endDate, batchHarvestDate, seasonId)
 				Dim batchId As Integer = GetBatchId(sysArgs, row.NzStr("BatchCode"), plantingId,
 				                                    receipt.DestinationFacility.PackerId, tran, batchHarvestDate)
-                packsToPallet = (
+                Dim supplierPacks = (
                                     From gr In grSupp.pGroup 
                                     Select gr.NzStr("PackNumber") 
                                     Distinct).ToList()
+                packsToPallet.AddRange(supplierPacks)
 
                 Try
                     ' Create all the packs
@@ -560,7 +561,7 @@ Public Class InventoryHelper
                     ' values applied before the next is yielded, and the header is processed only
                     ' after the loop ends.
                     For Each newPack In CreateReceiptedPackHeaders(sysArgs, tran, recHeader,
-                                                                    packsToPallet, countPackNums,
+                                                                    supplierPacks, countPackNums,
                                                                     grossweight, product.ID, Now, plantingId, batchId,
                                                                     facilityId:=receipt.DestinationFacilityId,
                                                                     harvestDate:=batchHarvestDate)
@@ -813,7 +814,7 @@ Public Class InventoryHelper
 											ByVal verifyOverAllocationDelegate As VerifyOverallocationDelegate) As IMethodResult
 		Dim errorMessage As String = String.Empty
 
-		If validator Is Nothing Then
+		If validator IsNot Nothing Then
 			validator.Init(New OrderAllocationOptions(validator.SysArgs, Nothing, validator.OrderId, validator.DespatchId, OrderAllocationMode.AllocatingPacks))
 		End If
 

@@ -114,11 +114,11 @@ Partial Public Class InwardsReceipt
             plant.PlantsRemaining -= plantsWasted
 
             If Not isCutProduct Then
-                ' Deducts unitsPerPallet times FruitPerPack and floors the result at zero.
-                ' Example: 95 remaining, 40 units and 3 fruit per pack gives 95 - 120, so 0 is
-                ' stored. The zero floor applies only on this path; the wasted-plants
-                ' deduction above has none.
-                plant.PlantsRemaining = If(plant.PlantsRemaining - (unitsPerPallet * product.FruitPerPack) >= 0, plant.PlantsRemaining - (unitsPerPallet * product.FruitPerPack), 0)
+                ' Deducts numPallets times unitsPerPallet times FruitPerPack and floors the
+                ' result at zero. Example: 95 remaining, 1 pallet of 40 units and 3 fruit per
+                ' pack gives 95 - 120, so 0 is stored. The zero floor applies only on this path;
+                ' the wasted-plants deduction above has none.
+                plant.PlantsRemaining = If(plant.PlantsRemaining - (numPallets * unitsPerPallet * product.FruitPerPack) >= 0, plant.PlantsRemaining - (numPallets * unitsPerPallet * product.FruitPerPack), 0)
             End If
             result = plant.SaveRecord()
             If result.Result <> IMethodResult.MethodResultStatus.Successful Then

@@ -93,14 +93,14 @@ Facility ON InwardsReceipt.DestinationFacilityId = Facility.FacilityId"
         If IsNumeric(extNum) Then
           ' Increments and keeps four digits, so "0041" becomes "0042".
           incNum = (CInt(extNum) + 1).ToString.PadLeft(4, "0"c)
-          extLoadNum = extLoadNum.Replace(extNum, incNum)
+          extLoadNum = extLoadNum.Substring(0, extLoadNum.Length - 4) & incNum
         Else
           Return GenerateNextExternalLoadNumber(CStr(extLoadNums.Rows(0)("SupplierCode")), CStr(extLoadNums.Rows(0)("LabelCode")))
         End If
       End If
       Return extLoadNum
     Catch ex As Exception
-      Return ""
+      Throw
     End Try
   End Function
 
@@ -122,7 +122,7 @@ Facility ON InwardsReceipt.DestinationFacilityId = Facility.FacilityId"
       If RecordCount(filter) > 0 Then
         Dim extNum As String = extLoadNum.Substring(extLoadNum.Length - 4, 4)
         Dim incNum As String = (CInt(extNum) + 1).ToString.PadLeft(4, "0"c)
-        extLoadNum = extLoadNum.Replace(extNum, incNum)
+        extLoadNum = extLoadNum.Substring(0, extLoadNum.Length - 4) & incNum
       Else
         Exit While
       End If
@@ -203,7 +203,8 @@ Facility ON InwardsReceipt.DestinationFacilityId = Facility.FacilityId"
         transManager.Process(processArgs)
       End If
 
-      SetInwardsReceiptAsReceived(receiptId, palletPackIds)
+      Dim receiptUpdater As New InwardsReceipt(mSysArgs, trans)
+      receiptUpdater.SetInwardsReceiptAsReceived(receiptId, palletPackIds)
 
 
       trans.Commit()

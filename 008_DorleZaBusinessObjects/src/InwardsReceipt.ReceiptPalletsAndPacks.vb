@@ -60,12 +60,12 @@ Partial Public Class InwardsReceipt
             ri = fac.OpenRecord(facilityId)
             If ri.Result <> IMethodResult.MethodResultStatus.Success Then
                 errMsg = ri.ErrorMessage
-                Return False
+                Throw New Exception(errMsg)
             End If
 
             If fac.PackerId <= 0 Then
                 errMsg = $"Cannot create packs: Packer not set for facility {fac.FacilityDescription}"
-                Return False
+                Throw New Exception(errMsg)
             End If
 
             batchRule = fac.GetBatchCreationRule
@@ -137,8 +137,8 @@ Partial Public Class InwardsReceipt
                     If productToPalletType.Result <> IMethodResult.MethodResultStatus.Success Then
                         errMsg =
                             "Product cannot be palletised. Please set up the correct Product to Pallet Type " &
-                            errMsg
-                        Return False
+                            productToPalletType.ErrorMessage
+                        Throw New Exception(errMsg)
                     End If
                 End If
                 Dim tp As TransPallet = th.CreateTransPallet

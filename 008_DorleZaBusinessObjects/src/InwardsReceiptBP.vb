@@ -243,9 +243,9 @@ as pq on pq.InwardsReceiptId = ir.InwardsReceiptId"
             ' The two bounds on ReceiptedDate carry their own names, StartReceiptDate and
             ' EndReceiptDate.
             lFilterParams.Add(New FilterParameter("ir", "ReceiptedDate", DbType.DateTime, receiptedDate.Date, ">=", "StartReceiptDate"))
-            ' The upper bound is the last tick of the same day: midnight of day D becomes D
-            ' 23:59:59.9999999, covering the whole day.
-            lFilterParams.Add(New FilterParameter("ir", "ReceiptedDate", DbType.DateTime, receiptedDate.Date.AddTicks(-1).AddDays(1), "<=", "EndReceiptDate"))
+            ' The upper bound is midnight of the next day, which is itself excluded, so the filter
+            ' covers the whole day.
+            lFilterParams.Add(New FilterParameter("ir", "ReceiptedDate", DbType.DateTime, receiptedDate.Date.AddDays(1), "<", "EndReceiptDate"))
         End If
 
         ' Deleted receipts are not excluded; DeletedDate is returned on each row.

@@ -962,6 +962,7 @@ Public Class InwardsTrans
 			' Remove records not in control list
 			For Each oId In unCheckedValues
 				.ClearFilterParameters()
+				.Id = oId
 				If RecordExists(filterArgs) Then
 					EnforceDelete = True
 					mr = DeleteRecordsByFilterArguments(filterArgs, False, True)

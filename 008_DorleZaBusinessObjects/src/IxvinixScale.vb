@@ -43,8 +43,8 @@ Public Class IxvinixScale
 
     ''' <summary>
     ''' A fragment without ETX is added to the buffer and reported invalid, and the buffer is
-    ''' emptied once it passes 50 characters. The buffer is cleared only after a successful read, so
-    ''' a frame that fails to parse leaves its earlier fragments in front of the next one.
+    ''' emptied once it passes 50 characters. The buffer is cleared as soon as a fragment holding ETX
+    ''' arrives, whether or not the joined frame then parses.
     ''' </summary>
     Public Function ConsumeInput(ByVal value As String) As DorleZa.Interfaces.IHardwarePeripheralInputHandler.InputResult Implements IHardwarePeripheralInputHandler.ConsumeInput
 
@@ -61,6 +61,7 @@ Public Class IxvinixScale
                 ' we have an ETX char , analyze the complete Data
                 '
                 value = DataBuffer & value
+                DataBuffer = String.Empty
             Else
                 '
                 ' No ETX Data , keep loading stuff in the Data buffer 

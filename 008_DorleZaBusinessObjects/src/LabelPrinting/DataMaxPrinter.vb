@@ -66,24 +66,30 @@ Public Class DataMaxPrinter
 
     ''' <summary>
     ''' One connection carries all items, sent in order. If Connect or a send throws, Disconnect is
-    ''' not reached.
+    ''' still called.
     ''' </summary>
     Shared Sub PrintBatch(ByVal ip As String, ByVal port As Integer, ByVal data As IList(Of String), ByVal logData As String)
         Dim printer As New DataMaxPrinter(ip, port)
-        printer.Connect()
-        For Each d As String In data
-            printer.Print(d, logData)
-        Next
-        printer.Disconnect()
+        Try
+            printer.Connect()
+            For Each d As String In data
+                printer.Print(d, logData)
+            Next
+        Finally
+            printer.Disconnect()
+        End Try
         printer = Nothing
     End Sub
     Shared Sub PrintBatch(ByVal ip As String, ByVal port As Integer, ByVal data As IList(Of Byte()), ByVal logData As String)
         Dim printer As New DataMaxPrinter(ip, port)
-        printer.Connect()
-        For Each d As Byte() In data
-            printer.Print(d, logData)
-        Next
-        printer.Disconnect()
+        Try
+            printer.Connect()
+            For Each d As Byte() In data
+                printer.Print(d, logData)
+            Next
+        Finally
+            printer.Disconnect()
+        End Try
         printer = Nothing
     End Sub
 

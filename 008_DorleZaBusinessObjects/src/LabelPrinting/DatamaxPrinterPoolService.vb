@@ -16,6 +16,7 @@ Public Class DatamaxPrinterPoolService
     ''' way.
     ''' </summary>
     Public Sub Shutdown()
+        IsStopping = True
         Try
             If printerCache Is Nothing OrElse printerCache.Count = 0 Then Exit Sub
             Dim w As Stopwatch = Stopwatch.StartNew

@@ -389,6 +389,7 @@ Public Overrides Function SaveCheckedListData(datObject As IDataObject, parentOb
             Next
             For Each unCheckedValue In unCheckedValues
                 .ClearFilterParameters()
+                .Id("=") = unCheckedValue
                 If RecordExists(filterArgs) Then
                 ' EnforceDelete stays True on this instance after the loop, and it changes how
                 ' later DeleteRecord calls on this instance behave.

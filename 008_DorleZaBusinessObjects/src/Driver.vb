@@ -600,6 +600,7 @@ Public Class Driver
                     For intIndex As Integer = 0 To checkedValues.Length - 1
                         childId = CInt(checkedValues(intIndex))
                         .ClearFilterParameters()
+                        .Id("=") = childId
 
                         If Not RecordExists(filtrArgs) Then
                             AddNew()

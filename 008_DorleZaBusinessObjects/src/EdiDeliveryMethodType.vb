@@ -787,15 +787,15 @@ Public Class EdiDeliveryMethodType
                     ' held. DeletedDate below refers to the record being deleted.
                     result = Me.OpenRecord(value)
 
+                    If Not result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
+                        Return result
+                    End If
+
                     ' The comparison uses the server's date rather than the client clock. A
                     ' DeletedDate already in the past ends the call with Success unless
                     ' EnforceDelete is set.
                     If Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                         Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
-                    End If
-
-                    If Not result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
-                        Return result
                     End If
 
                     ' Check this action is permitted.

@@ -466,6 +466,7 @@ Public Class EdiReportingUnit
 
             For Each checkSelect As Integer In unCheckedValues
                 .ClearFilterParameters()
+                .Id("=") = checkSelect
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim myResult As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

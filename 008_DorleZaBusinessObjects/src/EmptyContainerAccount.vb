@@ -1261,6 +1261,7 @@ Public Class EmptyContainerAccount
     Public Function FetchListForComboControlByDeletedDate(value As Date, includeNA As Boolean) As DataTable
         Dim filterArgs As New EmptyContainerAccount.FilterArguments
         With filterArgs
+            .DeletedDate(">=") = value
             If includeNA = False Then
                 'Set operator to > which will exclude any N/A or blank records from output 
                 .Id(">") = 0

@@ -817,11 +817,11 @@ Public Class EmptyContainerBalance
 
         Dim errors As New List(Of IValidateRecordResult)
 
-        ' A zero id is reported per field, so both messages can come back together.
-        If EmptyContainerTypeId = 0 Then
+        ' A zero or unset (-1) id is reported per field, so both messages can come back together.
+        If EmptyContainerTypeId = 0 OrElse EmptyContainerTypeId = -1 Then
             errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Empty Container Type must be specified."))
         End If
-        If EmptyContainerAccountId = 0 Then
+        If EmptyContainerAccountId = 0 OrElse EmptyContainerAccountId = -1 Then
             errors.Add(New ValidateRecordResult("EmptyContainerAccountId", "Empty Container Account must be specified."))
         End If
         Return errors
@@ -943,7 +943,7 @@ Public Class EmptyContainerBalance
 
                 Catch ex As Exception
 
-                    ' Only a SqlException carrying this error code gets the foreign-key message.
+                    ' Only a SqlException carrying this error number gets the foreign-key message.
                     ' Every other failure returns the generic message with the exception attached.
                     If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         'There is a foreign key constraint violated - return warning and not just a generic error

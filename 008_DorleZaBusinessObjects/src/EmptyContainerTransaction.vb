@@ -1080,6 +1080,7 @@ Public Class EmptyContainerTransaction
 			'Need to make a full record and do the dbcommand on this record only 
 			'so all children get the opportunity to add their operations
 			results = OpenRecord(value)
+			If results.Result <> MethodResultStatus.Successful Then Return results
 			' A record whose DeletedDate is earlier than the server date is treated as already
 			' deleted. It returns Successful without reversing the balance again, unless
 			' EnforceDelete is set. Because the operator is And rather than AndAlso, GetServerDate

@@ -689,6 +689,7 @@ Public Class EmptyContainerType
                 Dim thisId As Integer = CInt(checkedValues(i))
 
                 .ClearFilterParameters()
+                .Id = thisId
 
                 'check if the record with the particular child and parent id exists
                 'if not, create a new record

@@ -1203,6 +1203,7 @@ Public Class EntityAddress
             For i As Integer = 0 To checkedValues.Length - 1
                 With CInt(checkedValues(i))
                     filterArgs.ClearFilterParameters()
+                    filterArgs.Id("=") = CInt(checkedValues(i))
                     If Not RecordExists(filterArgs:=filterArgs) Then
                         AddNew()
                         Dim MethodResult As IMethodResult = SaveRecord(broadCastEvents:=False)

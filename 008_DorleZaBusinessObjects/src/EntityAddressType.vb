@@ -499,6 +499,7 @@ Public Class EntityAddressType : Inherits BaseBusinessClass : Implements IFileIm
             idvalue = CInt(checkedValues(i))
             With arg
                 .ClearFilterParameters()
+                .Id("=") = idvalue
             End With
             If Not RecordExists(arg) Then
                 Me.AddNew()
@@ -512,6 +513,7 @@ Public Class EntityAddressType : Inherits BaseBusinessClass : Implements IFileIm
             idvalue = CInt(unCheckedValues(i))
             With arg
                 .ClearFilterParameters()
+                .Id("=") = idvalue
             End With
             If RecordExists(arg) Then
                 Me.EnforceDelete = True

@@ -1017,7 +1017,7 @@ Public Class EntityBankAccount
 
   Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
     Dim errors As New List(Of IValidateRecordResult)
-    If EntityId = 0 Then
+    If EntityId <= 0 Then
       errors.Add(New ValidateRecordResult(FieldNames.EntityId, "Entity must be specified."))
     End If
     ' Format 2 needs only AusAccountNumber, and every other format id needs all four parts. Only
@@ -1116,12 +1116,12 @@ Public Class EntityBankAccount
         Case Else
           Try
             result = OpenRecord(value)
+            If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
             ' With EnforceDelete off, a record whose loaded DeletedDate is before the server date
             ' is reported as Success, and no delete command runs.
             If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
               Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
-            If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
             result = DeleteRecordOK(value, True)
             If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
             result = DeleteChildren(CInt(value), broadCastEvents, ignoreWarnings)

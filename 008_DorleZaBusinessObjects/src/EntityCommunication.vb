@@ -914,6 +914,7 @@ Public Class EntityCommunication
                     For i As Integer = 0 To checkedValues.Length - 1 'Add the newly checked data values
                         iValue = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = iValue
                         If Not RecordExists(filter) Then
                             AddNew()
                             'We proceed to call saveRecord (without broadcasting events) for this record

@@ -637,6 +637,7 @@ Public Class EntityCommunicationType
             Dim value As Integer = CInt(checkedValues(i))
 
             args.ClearFilterParameters()
+            args.Id() = value
             If RecordExists(args) = False Then
                 Me.AddNew()
                 Dim method As IMethodResult = Me.SaveRecord(False)

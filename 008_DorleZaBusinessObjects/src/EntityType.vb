@@ -455,6 +455,7 @@ Partial Public Class EntityType
             For i As Integer = 0 To checkedValues.Length - 1
                 Dim iChildId As Integer = CInt(checkedValues(i))
                 .ClearFilterParameters()
+                .Id = iChildId
                 If Not Me.RecordExists(args) Then
                     Me.AddNew()
                     ' Broadcasting is turned off for each save, so a batch does not raise one
@@ -640,14 +641,14 @@ Partial Public Class EntityType
         Try
             Dim method As IMethodResult = Me.OpenRecord(value)
 
+            If method.Result <> IMethodResult.MethodResultStatus.SUCCESS Then
+                Return method
+            End If
+
             ' A record whose deleted date is already in the past is treated as already deleted,
             ' and the call returns SUCCESS. Only EnforceDelete goes past this check.
             If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not Me.EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
-            End If
-
-            If method.Result <> IMethodResult.MethodResultStatus.SUCCESS Then
-                Return method
             End If
 
             method = Me.DeleteRecordOK(value, True)

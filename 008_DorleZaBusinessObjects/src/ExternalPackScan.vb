@@ -767,6 +767,7 @@ Public Class ExternalPackScan
             End Using
          End Using
       Catch ex As Exception
+         Throw
       End Try
    End Sub
 

@@ -179,7 +179,7 @@ Partial Public Class Facility
             myMethodResult = OpenRecord(value)
 
             ' If a Soft Delete is in progress and this record has already been deleted, then just return
-            If Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+            If myMethodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                 ' DELETE successful as far as the CALLER is concerned
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If

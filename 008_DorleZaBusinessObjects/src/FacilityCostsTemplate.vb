@@ -604,8 +604,12 @@ Public Class FacilityCostsTemplate
                     For child As Int32 = 0 To checkedValues.Length - 1
                         Dim checkedId As Int32 = CType(checkedValues(child), Int32)
                         .ClearFilterParameters()
+                        .FacilityId("=") = parentPrimaryKey
+                        .OperationalCostTemplateId("=") = checkedId
                         If Not RecordExists(filterArgs) Then
                             AddNew()
+                            Me.FacilityId = parentPrimaryKey
+                            Me.OperationalCostTemplateId = checkedId
                             Dim result As IMethodResult
                             result = SaveRecord(False)
                             If result.Result <> IMethodResult.MethodResultStatus.Successful Then
@@ -618,7 +622,8 @@ Public Class FacilityCostsTemplate
                     For child As Int32 = 0 To unCheckedValues.Length - 1
                         Dim checkedId As Int32 = CType(unCheckedValues(child), Int32)
                         .ClearFilterParameters()
-                        .Id("=") = checkedId
+                        .FacilityId("=") = parentPrimaryKey
+                        .OperationalCostTemplateId("=") = checkedId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete is set on this object and stays set for every later
                             ' delete it performs.
@@ -754,12 +759,12 @@ Public Class FacilityCostsTemplate
 
         Dim errors As New List(Of IValidateRecordResult)
 
-        ' Only 0 counts as unspecified here. The column default for a new row is -1.
-        If Me.FacilityId = 0 Then
+        ' 0 and the column default of -1 both count as unspecified here.
+        If Me.FacilityId <= 0 Then
             errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Facility must be specified."))
         End If
 
-        If Me.OperationalCostTemplateId = 0 Then
+        If Me.OperationalCostTemplateId <= 0 Then
             errors.Add(New ValidateRecordResult(FieldNames.OperationalCostTemplateId, "Operational Cost Template must be specified."))
         End If
 
@@ -1394,7 +1399,7 @@ Public Class FacilityCostsTemplate
 
             column = New DataColumn(DISPLAY_FIELDNAME, GetType(Int32))
             ' -1 is the "nothing chosen" value tested by the Facility property. ValidateRecord
-            ' checks only for 0.
+            ' rejects it.
             column.DefaultValue = -1
             .Columns.Add(column)
 
@@ -1439,7 +1444,9 @@ Public Class FacilityCostsTemplate
             filterArgs.OperationalCostTemplateId("=") = removedId
             If obj.OpenRecordByFilterArguments(filterArgs).Result = IMethodResult.MethodResultStatus.Successful Then
                 obj.EnforceDelete = True
-                obj.DeleteRecord(obj.ID, False, False)
+                If obj.DeleteRecord(obj.ID, False, False).Result <> IMethodResult.MethodResultStatus.Successful Then
+                    Return False
+                End If
             End If
             obj = Nothing
         Next

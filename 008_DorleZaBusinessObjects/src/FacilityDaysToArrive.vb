@@ -1070,10 +1070,10 @@ Public Class FacilityDaysToArrive
         Dim myResult As New List(Of IValidateRecordResult)
 
         'check mandatory fields
-        If FacilityId = 0 Then
+        If FacilityId = 0 OrElse FacilityId = -1 Then
             myResult.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Facility must be specified."))
         End If
-        If PortId = 0 Then
+        If PortId = 0 OrElse PortId = -1 Then
             myResult.Add(New ValidateRecordResult(FieldNames.PortId, "Port must be specified."))
         End If
         ' Only 0 is rejected for DaysToArrive. Any other value passes this check.
@@ -1187,14 +1187,14 @@ Public Class FacilityDaysToArrive
                         ' whatever data it held before.
                         myMethodResult = OpenRecord(value)
 
+                        If myMethodResult.Result <> MethodResultStatus.Success Then
+                            Return myMethodResult
+                        End If
+
                         'NOTE: Checks whether it is ok to delete the record
                         ' if it WAS ALREADY MARKED AS DELETED - and if it was an 'update to a child record'
                         If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                             Return New MethodResult(MethodResultStatus.Success)
-                        End If
-
-                        If myMethodResult.Result <> MethodResultStatus.Success Then
-                            Return myMethodResult
                         End If
 
                         ' Warnings are always ignored here, whatever ignoreWarnings the caller

@@ -457,8 +457,12 @@ Public Class FacilityDespatchEdiReportFormat
             For i As Integer = 0 To checkedValues.Length - 1
                 Dim checkedValueCast As Integer = CInt(checkedValues(i))
                 .ClearFilterParameters()
+                .FacilityId = parentIDCast
+                .DespatchEdiReportFormatId = checkedValueCast
                 If Not RecordExists(filterArgs) Then
                     AddNew()
+                    Me.FacilityId = parentIDCast
+                    Me.DespatchEdiReportFormatId = checkedValueCast
                     Dim res As IMethodResult = SaveRecord(False)
                     If res.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return res
@@ -469,7 +473,8 @@ Public Class FacilityDespatchEdiReportFormat
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim uncCheckedValuesCast As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
-                .Id = uncCheckedValuesCast
+                .FacilityId = parentIDCast
+                .DespatchEdiReportFormatId = uncCheckedValuesCast
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim res As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -562,7 +567,7 @@ Public Class FacilityDespatchEdiReportFormat
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         Dim errs As List(Of IValidateRecordResult) = New List(Of IValidateRecordResult)
 
-        If Me.FacilityId = 0 Then errs.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Facility must be specified."))
+        If Me.FacilityId <= 0 Then errs.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Facility must be specified."))
         If Me.DespatchEdiReportFormatId = 0 Then errs.Add(New ValidateRecordResult("DespatchEDIReportFormatId", "Despatch EDIReport Format must be specified."))
 
         Return errs
@@ -619,14 +624,14 @@ Public Class FacilityDespatchEdiReportFormat
 
         Try
             result = OpenRecord(value)
+            If result.Result <> IMethodResult.MethodResultStatus.Success Then
+                Return result
+            End If
             'if "Delete" means 'mark the record as being deleted" then if the record has already been deleted then just
             '...return with success (nothing more to do)
             If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 '...return with success (nothing more to do)
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
-            End If
-            If result.Result <> IMethodResult.MethodResultStatus.Success Then
-                Return result
             End If
             'Check that any constraints / business rules are satisfied
             result = DeleteRecordOK(value, True)

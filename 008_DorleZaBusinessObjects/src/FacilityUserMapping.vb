@@ -442,8 +442,12 @@ End Function
                     For i As Integer = 0 To checkedValues.Length - 1
                         iIn = checkedValues(i)
                         .ClearFilterParameters()
+                        .FacilityId("=") = iOut
+                        .AppUserId("=") = iIn
                         If Not RecordExists(filter) Then
                             AddNew()
+                            FacilityId = iOut
+                            AppUserId = iIn
                             Dim saveresult As IMethodResult = SaveRecord(False)
                             If saveresult.Result <> IMethodResult.MethodResultStatus.Successful Then
                                 Return saveresult

@@ -543,7 +543,11 @@ Public Class FairTradeRate
         errors = ValidateRecord()
         ' The database checks run even when field validation has already failed, so all errors
         ' come back in one result.
-        ValidateRecordUsingDatabase(errors)
+        Try
+            ValidateRecordUsingDatabase(errors)
+        Catch ex As Exception
+            Return New MethodResult("Error Saving Fair Trade Rate", ex)
+        End Try
 
         If errors.Count > 0 Then
             Return New MethodResult(errors)
@@ -639,6 +643,7 @@ Public Class FairTradeRate
                 fTrtId = CInt((checkedValues(indx)))
 
                 .ClearFilterParameters()
+                .Id = fTrtId
                 ' Check if this record already exists, if not then create it.
                 If (Me.RecordExists(fltArgsFairTradeRate) = False) Then
                     Me.AddNew()
@@ -656,6 +661,7 @@ Public Class FairTradeRate
                 fTrtId = CInt((unCheckedValues(indx)))
 
                 .ClearFilterParameters()
+                .Id = fTrtId
                 ' Delete this record if it exists.
                 If (Me.RecordExists(fltArgsFairTradeRate) = True) Then
                     Me.EnforceDelete = True
@@ -1497,9 +1503,9 @@ Public Class FairTradeRate
                 Return (ExecuteScalar(Of Integer)(mSysArgs, mDbTransaction, cmd, 0) = 0)
             End Using
         Catch ex As Exception
-            ' Any failure of the count query makes this return False. The save then reports
-            ' the overlap message rather than the database error.
-            Return False
+            ' Any failure of the count query is passed on to the caller rather than being
+            ' reported as an overlap.
+            Throw
         End Try
     End Function
 

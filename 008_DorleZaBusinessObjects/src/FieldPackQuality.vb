@@ -424,6 +424,7 @@ Imports System.Data.Common
                         thisId = CInt(checkedValues(i))
 
                         .ClearFilterParameters()
+                        .Id() = thisId
                         If Not Me.RecordExists(filterArgs) Then
                             Me.AddNew()
                             ' Add a new child record

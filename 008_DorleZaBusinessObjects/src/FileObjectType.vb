@@ -920,6 +920,7 @@ Public Class FileObjectType
                     Dim fileObjectTypeId As Integer = checkedValues(i)
 
                     filterArgs.ClearFilterParameters()
+                    filterArgs.Id("=") = fileObjectTypeId
 
                     If Not RecordExists(filterArgs) Then
                         AddNew()

@@ -611,6 +611,7 @@
 			For index = 0 To checkedValues.Length - 1
                 Dim v As Integer = CType(checkedValues(index), Integer)
                 .ClearFilterParameters()
+                .Id("=") = v
                 If Me.RecordExists(f) Then Continue For
 
                 AddNew()
@@ -842,7 +843,7 @@
             End If
 			Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Completed)
 		Catch ex As Exception
-			' A SQL exception with this error code is reported through the foreign-key constraint
+			' A SQL exception with this error number is reported through the foreign-key constraint
 			' message. Any other exception gets the generic delete error.
 			If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
 				Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)

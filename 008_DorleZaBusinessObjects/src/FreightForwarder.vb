@@ -638,7 +638,7 @@ Imports System.Runtime.Serialization
 
     ''' <summary>
     ''' Checks the fields only, without the database. Code and description must be non-empty, and
-    ''' EntityId must not be 0.
+    ''' EntityId must not be 0 or -1.
     ''' </summary>
     Public Overrides Function ValidateRecord() As System.Collections.Generic.List(Of Torvovia.Interfaces.IValidateRecordResult)
         Dim errors As New List(Of IValidateRecordResult)
@@ -648,7 +648,7 @@ Imports System.Runtime.Serialization
         If String.IsNullOrEmpty(Me.FreightForwarderDescription) Then
             errors.Add(New ValidateRecordResult(FreightForwarder.DISPLAY_FIELDNAME, "Description must be specified."))
         End If
-        If Me.EntityId = 0 Then
+        If Me.EntityId = 0 OrElse Me.EntityId = -1 Then
             errors.Add(New ValidateRecordResult("EntityId", "Entity must be specified."))
         End If
         Return errors
@@ -1300,8 +1300,8 @@ Imports System.Runtime.Serialization
 
             c = New DataColumn("EntityId", GetType(Integer))
             With c
-                ' -1 means no entity has been chosen. ValidateRecord only rejects 0, and the
-                ' Entity property treats -1 as blank.
+                ' -1 means no entity has been chosen. ValidateRecord rejects it as well as 0, and
+                ' the Entity property treats -1 as blank.
                 .DefaultValue = -1
             End With
             .Columns.Add(c)

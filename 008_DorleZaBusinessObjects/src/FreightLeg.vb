@@ -860,9 +860,9 @@ Public Class FreightLeg
                 Return ExecuteScalar(Of Integer)(mSysArgs.Db, cmd, 0) + 1
             End Using
         Catch ex As Exception
-            ' Any failure, including a lost connection, yields 1 instead of an exception.
-            ' Callers cannot tell this apart from a despatch with no legs.
-            Return 1
+            ' Any failure, including a lost connection, yields 0 instead of an exception.
+            ' 0 is never a valid leg number and ValidateRecord rejects it, so the leg is not saved.
+            Return 0
         End Try
 
     End Function

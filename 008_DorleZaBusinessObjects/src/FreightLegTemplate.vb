@@ -1080,7 +1080,7 @@ Public Class FreightLegTemplate
         Dim iSQLFetch As String = "SELECT [dbo].[FreightLegTemplate].FreightLegTemplateSetId AS [Set] FROM [dbo].[FreightLegTemplate]"
         Dim iSQLWhere As String = ""
         Dim iSQLGroupBy As String = String.Empty
-        Dim iSQLOrderBy As String = "[dbo].[FreightLegTemplate] DESC"
+        Dim iSQLOrderBy As String = " ORDER BY [dbo].[FreightLegTemplate].FreightLegTemplateSetId DESC"
         Return FetchList(iFilter, iSQLFetch, iSQLGroupBy, iSQLOrderBy, iSQLWhere)
     End Function
 

@@ -518,6 +518,7 @@ Public Class FreightLegTemplateSet
                 Dim existingParentId As Integer = checkedValues(i)
 
                 .ClearFilterParameters()
+                .Id() = existingParentId
                 If Not RecordExists(args) Then
                     AddNew()
                     Dim result1 As IMethodResult = SaveRecord(False)
@@ -728,8 +729,9 @@ Public Class FreightLegTemplateSet
                 Return result2
         End Select
 
-        ' Steps in order: open the record. Unless EnforceDelete is set, return success without
-        ' deleting when its DeletedDate is before the server date. Then check DeleteRecordOK,
+        ' Steps in order: open the record and check the result. Unless EnforceDelete is set,
+        ' return success without deleting when its DeletedDate is before the server date.
+        ' Then check DeleteRecordOK,
         ' delete the children, and run the delete command for this id. Each step returns its own
         ' failure, and the audit and broadcast come only after all of them.
         Try
@@ -739,8 +741,8 @@ Public Class FreightLegTemplateSet
             '  Verify record is marked for deletion.
             '    Physically delete the record if marked for deletion on a date prior to the current
             '    server date.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New Core.MethodResult(IMethodResult.MethodResultStatus.Success)
             If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
+            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New Core.MethodResult(IMethodResult.MethodResultStatus.Success)
 
             '   Can we really delete the record or does it warrant just marking
             '   the record for deletion.

@@ -778,6 +778,7 @@ Public Class FreshInsightsDataConfiguration
                 For Each value As Integer In unCheckedValues
                     With filterArgs
                         .ClearFilterParameters()
+                        .Id("=") = value
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

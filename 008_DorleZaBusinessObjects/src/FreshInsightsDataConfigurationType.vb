@@ -465,6 +465,7 @@ Public Class FreshInsightsDataConfigurationType
             For i = 0 To checkedValues.Length - 1
                 itmId = checkedValues(i)
                 .ClearFilterParameters()
+                .Id() = itmId
                 If RecordExists(oArgs) = False Then
                     'Add New Record
                     AddNew()

@@ -803,7 +803,7 @@ Public Class FreshPlatformReportConfiguration
         ' of only the first.
         Dim errors As New List(Of IValidateRecordResult)
         If FreshPlatformReportTypeId = 0 Then errors.Add(New ValidateRecordResult(FreshPlatformReportConfiguration.DISPLAY_FIELDNAME, "Fresh Platform Report Type must be specified."))
-        If Facilityid = 0 Then errors.Add(New ValidateRecordResult("Facilityid", "Facility must be specified."))
+        If Facilityid = 0 OrElse Facilityid = -1 Then errors.Add(New ValidateRecordResult("Facilityid", "Facility must be specified."))
         If FreshPlatformAssessmentTypeId = 0 Then errors.Add(New ValidateRecordResult("FreshPlatformAssessmentTypeId", "Fresh Platform Assessment Type must be specified."))
         If String.IsNullOrEmpty(FreshPlatformFacility) Then errors.Add(New ValidateRecordResult("FreshPlatformFacility", "Fresh Platform Facility must be specified."))
         If ProduceId = 0 Then errors.Add(New ValidateRecordResult("ProduceId", "Produce must be specified."))

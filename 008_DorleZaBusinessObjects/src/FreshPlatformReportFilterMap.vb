@@ -571,8 +571,12 @@ Imports Torvovia.Interfaces
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim intChildId As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .FreshPlatformReportFilterTypeId = intParentId
+                        .FreshPlatformAttributeTypeId = intChildId
                         If Not Me.RecordExists(filterArgs) Then
                             Me.AddNew()
+                            Me.FreshPlatformReportFilterTypeId = intParentId
+                            Me.FreshPlatformAttributeTypeId = intChildId
                             Dim result = Me.SaveRecord(False)
                             If result.Result <> IMethodResult.MethodResultStatus.Success Then
                                 Return result
@@ -583,7 +587,8 @@ Imports Torvovia.Interfaces
                     For j As Integer = 0 To unCheckedValues.Length - 1
                         Dim intChildId As Integer = CInt(unCheckedValues(j))
                         .ClearFilterParameters()
-                        .Id = intChildId
+                        .FreshPlatformReportFilterTypeId = intParentId
+                        .FreshPlatformAttributeTypeId = intChildId
                         If Me.RecordExists(filterArgs) Then
                             ' EnforceDelete is set on this object and stays set after the
                             ' loop, so later deletes through this object also see it.

@@ -781,15 +781,15 @@ Public Class FreshPlatformReportFilterType
                     ' stored row.
                     Dim resultMsg As Torvovia.Interfaces.IMethodResult = Me.OpenRecord(value)
 
+                    If resultMsg.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then
+                        Return resultMsg
+                    End If
+
                     ' A record whose DeletedDate is before the server date counts as already
                     ' deleted and is reported as Successful with no further work. EnforceDelete
                     ' overrides this. The server's date is used, not the client clock.
                     If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False) Then
                         Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful)
-                    End If
-
-                    If resultMsg.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then
-                        Return resultMsg
                     End If
 
                     ' The order is the checks, then the children, then the row itself. Each step

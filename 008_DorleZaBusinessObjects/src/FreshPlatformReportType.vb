@@ -419,6 +419,7 @@ Public Class FreshPlatformReportType
             For i As Integer = 0 To checkedValues.Length - 1
                 Id = CInt(checkedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = Id
                 If Not RecordExists(FilterArguments) Then
                     Me.AddNew()
                     Dim result = Me.SaveRecord(False)

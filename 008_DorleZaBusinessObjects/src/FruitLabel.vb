@@ -157,7 +157,7 @@ Public Class FruitLabel
                 Return FieldNames.FruitLabelId
             Case "FruitLabelCode"
                 Return FieldNames.FruitLabelCode
-            Case DISPLAY_FIELDNAME
+            Case DISPLAY_FIELDNAME, "DescriptionField"
                 Return FieldNames.FruitLabelDescription
             Case "Plu"
                 Return FieldNames.Plu

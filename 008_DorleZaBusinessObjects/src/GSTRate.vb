@@ -478,7 +478,7 @@ Public Class GSTRate
 
     <System.ComponentModel.DisplayName("Rate")> _
     <RadPropertyKey("[dbo].[GSTRate]", FieldNames.Rate)> _
-    <StringLength(12)> <Required(ErrorMessage:="Rate is required")> _
+    <Required(ErrorMessage:="Rate is required")> _
     Public Property Rate() As Decimal
         Get
             Return mDataRow.Item(FieldNames.Rate)
@@ -1533,8 +1533,11 @@ Public Class GSTRate
 
             ' Loads the period containing queryDate into this instance. As its summary states,
             ' OpenRecordByFilterArguments treats more than one match as an error.
-            OpenRecordByFilterArguments(myFilterArguments)
+            If OpenRecordByFilterArguments(myFilterArguments).Result = IMethodResult.MethodResultStatus.Success Then
+                Return Rate
+            End If
         End With
+        Return 0
     End Function
 
     Private Function IsRateUniqueForTimePeriod(dStart As Date, dEnd As Date, nExcludeId As Integer) As Boolean
@@ -1545,9 +1548,10 @@ Public Class GSTRate
         ' Two inclusive periods overlap when one contains an end of the other or lies wholly
         ' inside it, and the three tests cover those cases. Example: a stored period covering
         ' days 10 to 20 against a new one covering days 15 to 30 matches the first test,
-        ' because the stored period contains the new start. There is no DeletedDate condition,
-        ' so rows with a DeletedDate are counted as well.
+        ' because the stored period contains the new start. Rows with a DeletedDate are not
+        ' counted.
         szSql = "Select Count(*) From GSTRate Where GSTRateId <> @Id And " & _
+                "(DeletedDate IS NULL OR DeletedDate = @NotDeletedDate) And " & _
                 "((StartDate <= @StartDate AND EndDate >= @StartDate) OR (EndDate >= @EndDate AND StartDate <= @EndDate) OR " & _
                 "(StartDate >= @StartDate AND EndDate <= @EndDate))"
 
@@ -1557,8 +1561,9 @@ Public Class GSTRate
         mDb.AddInParameter(cmdCheckDate, GSTRate.DISPLAY_FIELDNAME, DbType.DateTime, dStart)
         mDb.AddInParameter(cmdCheckDate, "EndDate", DbType.DateTime, dEnd)
         mDb.AddInParameter(cmdCheckDate, "Id", DbType.Int32, nExcludeId)
+        mDb.AddInParameter(cmdCheckDate, "NotDeletedDate", DbType.DateTime, Constants.EmptyDateValue)
         Try
-            nCount = CInt(mDb.ExecuteScalar(cmdCheckDate))
+            nCount = Data.ExecuteScalar(Of Integer)(mSysArgs, mDbTransaction, cmdCheckDate, 0)
         Catch ex As Exception
             Throw New Exception(ex.Message)
         End Try
@@ -1573,11 +1578,11 @@ Public Class GSTRate
     ''' <param name="dReferenceDate">Valuation date</param>
     ''' <returns>Current GST rate (or 0 if none is set)</returns>
     Public Shared Function GetGSTRate(ByVal dReferenceDate As Date, sysargs As ISystemArguments) As Decimal
-        ' There is no DeletedDate condition, so soft-deleted periods are matched too. When no
+        ' Soft-deleted periods are not matched. When no
         ' period contains the date, ExecuteScalar returns Nothing and CDec turns that into 0.
         ' IsNull gives 0 for a null Rate. With more than one match, the first row returned is
         ' used.
-        Dim szSql As String = "Select IsNUll(Rate,0)  From GSTRate Where StartDate <= @RefDate AND EndDate >= @RefDate"
+        Dim szSql As String = "Select IsNUll(Rate,0)  From GSTRate Where StartDate <= @RefDate AND EndDate >= @RefDate AND (DeletedDate IS NULL OR DeletedDate = @NotDeletedDate)"
         Dim cmdGetRate As DbCommand
 
         cmdGetRate = sysargs.Db.GetSqlStringCommand(szSql)
@@ -1585,6 +1590,7 @@ Public Class GSTRate
         ' on the last day of a period whose EndDate is stored as midnight of that day falls
         ' outside the period.
         sysargs.Db.AddInParameter(cmdGetRate, "RefDate", DbType.DateTime, dReferenceDate)
+        sysargs.Db.AddInParameter(cmdGetRate, "NotDeletedDate", DbType.DateTime, Constants.EmptyDateValue)
 
         Return CDec(sysargs.Db.ExecuteScalar(cmdGetRate))
     End Function

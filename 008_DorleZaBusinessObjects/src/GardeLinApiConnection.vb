@@ -728,9 +728,9 @@ End Function
        ' SkipDbUniquesness turns off both the duplicate check and the time stamp check. The
        ' UPDATE's WHERE clause still detects concurrent changes at save time.
        If SkipDbUniquesness = False Then
-           ' Duplicate detection runs only for new records. An edit that changes key or code to
-           ' match another row is not counted here.
-           If Me.IsNew Then
+           ' Duplicate detection runs for new records and for changed existing records. An edit
+           ' that changes key or code to match another row is counted here.
+           If Me.IsNew OrElse Me.HasChanges Then
 
                Dim filterArgs As New FilterArguments
                With filterArgs
@@ -848,7 +848,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
                Catch ex As System.Exception
                    If TypeOf (ex) Is System.Data.SqlClient.SqlException Then
                        Dim sqlEx As System.Data.SqlClient.SqlException = ex
-                       ' Only this error code gets the foreign-key message from
+                       ' Only this error number gets the foreign-key message from
                        ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the
                        ' generic deleting message.
                        If sqlEx.Number = 547 Then

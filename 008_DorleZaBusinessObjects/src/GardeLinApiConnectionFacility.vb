@@ -502,8 +502,12 @@ Public Class GardeLinApiConnectionFacility : Inherits Torvovia.Core.BaseBusiness
           For n As Integer = 0 To checkedValues.Length - 1
             Dim childId As Integer = checkedValues(n)
             .ClearFilterParameters()
+            .GardeLinApiConnectionId("="c) = pId
+            .FacilityId("="c) = childId
             If Not RecordExists(dFilter) Then
               AddNew()
+              Me.GardeLinApiConnectionId = pId
+              Me.FacilityId = childId
               Dim oSaveResult As IMethodResult = SaveRecord(False)
               If oSaveResult.Result <> IMethodResult.MethodResultStatus.OK Then
                 Return oSaveResult
@@ -515,7 +519,8 @@ Public Class GardeLinApiConnectionFacility : Inherits Torvovia.Core.BaseBusiness
           For n As Integer = 0 To unCheckedValues.Length - 1
             Dim unCheckedValue As Integer = unCheckedValues(n)
             .ClearFilterParameters()
-            .Id = unCheckedValue
+            .GardeLinApiConnectionId("="c) = pId
+            .FacilityId("="c) = unCheckedValue
             If RecordExists(dFilter) Then
               ' EnforceDelete stays True on this instance after the method returns, which
               ' changes later DeleteRecord and delete-filter behaviour.

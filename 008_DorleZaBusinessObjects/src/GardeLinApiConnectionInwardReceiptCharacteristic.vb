@@ -1420,8 +1420,8 @@ Public Class GardeLinApiConnectionInwardReceiptCharacteristic
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         Dim errors As New List(Of IValidateRecordResult)
 
-        ' Only 0 is rejected here. Id fields left at their column default pass this check.
-        If Me.UniqueParentId = 0 Then
+        ' 0 is rejected here, and so is the -1 column default of the connection id.
+        If Me.UniqueParentId = 0 OrElse Me.UniqueParentId = -1 Then
             errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "GardeLin Api Connection must be specified."))
         End If
 

@@ -498,8 +498,12 @@ Imports System.Data.Common
                         ' Clearing drops the default DeletedDate parameter, so the existence
                         ' checks also see soft-deleted rows.
                         .ClearFilterParameters()
+                        .GardeLinApiConnectionId("=") = myParentId
+                        .MarketerId("=") = checkedValue
                         If Not Me.RecordExists(filterArgs:=CType(filterArgs, IFilterArguments)) Then
                             Me.AddNew()
+                            Me.GardeLinApiConnectionId = myParentId
+                            Me.MarketerId = checkedValue
                             ' Saved without broadcasting; a failure stops the loop and
                             ' returns, and rows already saved stay saved.
                             Dim result = SaveRecord(False)
@@ -511,7 +515,8 @@ Imports System.Data.Common
                     For recordSelect As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedValue As Integer = CInt(unCheckedValues(recordSelect))
                         .ClearFilterParameters()
-                        .Id("=") = unCheckedValue
+                        .GardeLinApiConnectionId("=") = myParentId
+                        .MarketerId("=") = unCheckedValue
                         If Me.RecordExists(filterArgs:=CType(filterArgs, IFilterArguments)) Then
                             ' EnforceDelete stays True on this instance after the loop. Later
                             ' DeleteRecord calls on it skip the already-deleted shortcut, and

@@ -1639,9 +1639,9 @@ Public Class GardeLinApiConnectionPackSummaryCharacteristic
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         Dim errors As New List(Of IValidateRecordResult)
 
-        ' Only 0 is rejected for either key. The connection column defaults to -1, so that
-        ' value passes this check.
-        If UniqueParentId = 0 Then
+        ' The connection column defaults to -1, so any value below 1 is rejected for it.
+        ' Only 0 is rejected for the characteristic type.
+        If UniqueParentId <= 0 Then
             errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "GardeLin Api Connection must be specified."))
         End If
 

@@ -1765,7 +1765,7 @@ Public Class GardeLinApiConnectionSohCharacteristic
                 If HasChanges = False Then Return New MethodResult(MethodResultStatus.Ok)
 
                 Try
-                    Dim cmd As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
+                    Using cmd As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
                     ' Execute command and if command failed then must ignore time stamp 
                     If Data.ExecuteNonQuery(mSysArgs, mDbTransaction, cmd) = 0 Then
                         ' Zero affected rows means the id and timestamp pair no longer matched, so
@@ -1800,6 +1800,7 @@ Public Class GardeLinApiConnectionSohCharacteristic
                     ' OldId and mbIsNew are updated last, so the next save issues an UPDATE
                     ' against the id just written.
                     result.Result = MethodResultStatus.Ok
+                    End Using
                 Catch ex As Exception
                     ' Any failure during execution, including a bad ReturnId, becomes a failed
                     ' result. The row keeps its pending changes and is not accepted.
@@ -1857,8 +1858,8 @@ Public Class GardeLinApiConnectionSohCharacteristic
 
         Dim errors As New List(Of IValidateRecordResult)
 
-        ' 0 counts as unspecified for both ids.
-        If UniqueParentId = 0 Then
+        ' 0 counts as unspecified for both ids, and -1 is the unset connection default.
+        If UniqueParentId <= 0 Then
             errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "GardeLin Api Connection must be specified."))
         End If
         If CharacteristicTypeId = 0 Then

@@ -428,6 +428,7 @@ Public Class GardeLinExportRule
             myId = CInt(checkedValues(count))
             With myFilterArgs
                 .ClearFilterParameters()
+                .Id("=") = myId
                 If Not Me.RecordExists(myFilterArgs) Then
                     Me.AddNew()
                     Dim myMethodResult = Me.SaveRecord(False)

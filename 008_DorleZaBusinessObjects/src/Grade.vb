@@ -904,6 +904,7 @@ Public Class Grade
                         Dim existingObjectIdValue As Integer = CInt(checkedValues(i))
 
                         .ClearFilterParameters()
+                        .Id("=") = existingObjectIdValue
                         If RecordExists(filterArgs) = False Then
                             Me.AddNew()
 

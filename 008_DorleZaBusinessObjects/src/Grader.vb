@@ -2229,6 +2229,9 @@ Public Class Grader : Inherits BaseBusinessClass
                                     If packrunObject.FacilityId = grdr.FacilityId Then
                                         packrunObject.PaymentRunId = -1
                                         res = packrunObject.SaveRecord()
+                                        If res.Result <> IMethodResult.MethodResultStatus.Successful Then
+                                            Throw New Exception(res.ErrorMessage)
+                                        End If
 
                                         packrunToGraderFilter.PackrunId("=") = CType(packrunObject.ID, Integer)
                                         packrunToGraderFilter.GraderId("=") = CType(grdr.ID, Integer)

@@ -648,7 +648,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, broadCastEvents As
 				If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, value)
 				retVal = New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
 			Catch ex As Exception
-				' Only SqlExceptions with this error code are turned into the foreign-key
+				' Only SqlExceptions with this error number are turned into the foreign-key
 				' constraint message. All other failures get the generic text below.
 				If TypeOf (ex) Is Data.SqlClient.SqlException Then
 					Dim sqlex As Data.SqlClient.SqlException = ex

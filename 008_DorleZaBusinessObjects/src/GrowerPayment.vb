@@ -913,8 +913,8 @@ Public Class GrowerPayment
     ''' </summary>
     ''' <returns>True if DataRow can be inserted or updated.</returns>
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
-        ' Checks only what can be decided in memory. A zero payment run id or packrun id
-        ' counts as not specified.
+        ' Checks only what can be decided in memory. A zero payment run id, or a zero or -1
+        ' packrun id, counts as not specified.
         Dim errors As New List(Of IValidateRecordResult)
 
         If String.IsNullOrEmpty(Me.InvoiceNumber) Then
@@ -929,7 +929,7 @@ Public Class GrowerPayment
             errors.Add(New ValidateRecordResult("PaymentRunID", "Payment Run must be specified."))
         End If
 
-        If Me.PackrunId = 0 Then
+        If Me.PackrunId = 0 OrElse Me.PackrunId = -1 Then
             errors.Add(New ValidateRecordResult("PackrunID", "Packrun must be specified."))
         End If
 

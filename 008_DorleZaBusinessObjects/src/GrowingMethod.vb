@@ -626,7 +626,7 @@ Public Class GrowingMethod
             End With
 
             If RecordCount(args) > 0 Then
-                errors.Add(New ValidateRecordResult(FieldNames.Code, "A record with this Alternative Code already exists.  Note: Check for any deleted record(s) which may conflict and reactivate if necessary."))
+                errors.Add(New ValidateRecordResult(FieldNames.AlternativeCode, "A record with this Alternative Code already exists.  Note: Check for any deleted record(s) which may conflict and reactivate if necessary."))
             End If
         End If
     End Sub
@@ -674,10 +674,10 @@ Public Class GrowingMethod
                     ' The record is opened first so that DeletedDate holds the stored value. A
                     ' record whose DeletedDate is already before the server date is treated as
                     ' deleted and returns Ok, unless EnforceDelete is set.
+                    If deleteResult.Result <> IMethodResult.MethodResultStatus.Ok Then Return deleteResult 'Failed open 
                     If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then                  'Record is already deleted - DeletedDate is set in the past
                         Return New MethodResult(IMethodResult.MethodResultStatus.Ok)
                     End If
-                    If deleteResult.Result <> IMethodResult.MethodResultStatus.Ok Then Return deleteResult 'Failed open 
 
                     ' ignoreWarnings is passed as True here, so warnings from the delete checks
                     ' never stop this delete.

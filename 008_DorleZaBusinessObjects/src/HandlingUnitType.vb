@@ -522,6 +522,7 @@ Public Class HandlingUnitType : Inherits BaseBusinessClass : Implements ICharact
             value = unCheckedValues(i)
             With filterArgs
                 .ClearFilterParameters()
+                .Id = value
             End With
 
             If RecordExists(filterArgs) Then
@@ -726,6 +727,9 @@ Public Class HandlingUnitType : Inherits BaseBusinessClass : Implements ICharact
             ' Before deleting, open the record to be deleted in order to 
             '  get the value of the timestamp for concurrency control in the delete
             rslt = OpenRecord(value)
+            If rslt.Result <> IMethodResult.MethodResultStatus.Success Then
+                Return rslt
+            End If
             ' SoftDelete: The following line should be used where the
             '  Record Deleted Date is a required field (ie in most circumstances)
             If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
@@ -1431,7 +1435,7 @@ Public Class HandlingUnitType : Inherits BaseBusinessClass : Implements ICharact
 
     Public ReadOnly Property DisplayClassName() As String Implements ICharacteristicType.DisplayClassName
         Get
-            Return "Customer"
+            Return ClassNameToText
         End Get
     End Property
 

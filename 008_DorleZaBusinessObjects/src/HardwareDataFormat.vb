@@ -670,11 +670,11 @@ Public Class HardwareDataFormat
 
             'Open the existing record
             dbResult = OpenRecord(value)
+            If dbResult.Result <> IMethodResult.MethodResultStatus.Success Then Return dbResult
             'exit if trying to delete an already deleted record.
             If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
-            If dbResult.Result <> IMethodResult.MethodResultStatus.Success Then Return dbResult
 
             'Check if OK to delete with business rules
             dbResult = DeleteRecordOK(value, ignoreWarnings:=True)
@@ -703,7 +703,7 @@ Public Class HardwareDataFormat
 
         Catch ex As Exception
 
-            ' A SqlException with this error code is turned into the foreign-key message. Any
+            ' A SqlException with this error number is turned into the foreign-key message. Any
             ' other exception gets the generic delete message.
             If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)

@@ -826,6 +826,7 @@ UIHint("HiddenInput")>
     Try
       Dim mr As IMethodResult
       mr = Me.OpenRecord(value)
+      If mr.Result <> IMethodResult.MethodResultStatus.Success Then Return mr
 
       ' A DeletedDate earlier than the server date marks a record that is already deleted.
       ' Unless EnforceDelete is set, deleting it again returns Success without further checks or
@@ -833,8 +834,6 @@ UIHint("HiddenInput")>
       If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
       End If
-
-      If mr.Result <> IMethodResult.MethodResultStatus.Success Then Return mr
 
       ' ignoreWarnings is passed as True, so only errors from DeleteRecordOK stop the delete
       ' here. The caller's ignoreWarnings reaches DeleteChildren and the remote provider only.
@@ -1632,8 +1631,8 @@ UIHint("HiddenInput")>
                          "INNER JOIN Season " &
                          "ON Planting.SeasonId = Season.SeasonId"
     Dim strSQLWhere As String = CreateWhereFromArrayList(args)
-    Using cmd As DbCommand = CreateCommand(mDb, Nothing, args, strSQL, strSQLWhere, String.Empty, String.Empty)
-      Return ExecuteScalar(Of Integer)(SysArgs, cmd, 0)
+    Using cmd As DbCommand = CreateCommand(mDb, mDbTransaction, args, strSQL, strSQLWhere, String.Empty, String.Empty)
+      Return CInt(ExecuteDataTable(mSysArgs, mDbTransaction, cmd).Rows(0)(0))
     End Using
   End Function
 #End Region

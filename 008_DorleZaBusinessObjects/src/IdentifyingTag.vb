@@ -552,6 +552,7 @@ Public Class IdentifyingTag
 
 				Dim intChecked As Integer = CInt(checkedValues(intItemLoop))
 				.ClearFilterParameters()
+				.Id() = intChecked
 
 
 				' Do we need to create a new record ?
@@ -807,14 +808,13 @@ Public Class IdentifyingTag
 
 			ret = OpenRecord(value)
 
+			If ret.Result <> IMethodResult.MethodResultStatus.Success Then
+				Return ret
+			End If
 
 			' Check that recordDeletedDate is not current
 			If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
 				Return New MethodResult(IMethodResult.MethodResultStatus.Success)
-			End If
-
-			If ret.Result <> IMethodResult.MethodResultStatus.Success Then
-				Return ret
 			End If
 
 			' Order matters: the OK check, then child records, then this record. A failure at

@@ -666,8 +666,8 @@ Public Class ImportProductMapping
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         'Purpose: Validate the record for saving
         Dim errors As New List(Of IValidateRecordResult)
-        ' For an Integer, Nothing is 0, so only 0 is flagged here.
-        If ProductId = Nothing Then
+        ' For an Integer, Nothing is 0. ProductId also flags its column default, -1.
+        If ProductId = Nothing OrElse ProductId = -1 Then
             errors.Add(New ValidateRecordResult("ProductId", "Product must be specified."))
         End If
         If InventoryImportFormatId = Nothing Then
@@ -690,9 +690,9 @@ Public Class ImportProductMapping
         'No Mapping Code Can Exist which matches the existing mapping codes for that InventoryImportFormat.
         Dim parameterNames As New List(Of String)
         For i As Integer = 0 To mappings.Length - 1
-            parameterNames.Add("@MappingCode" & i)
+            parameterNames.Add(String.Format("CHARINDEX(';' + @MappingCode{0} + ';', ';' + MappingCode + ';') > 0", i))
         Next
-        Dim mappingCodeFilter As String = String.Format("MappingCode IN ({0})", String.Join(",", parameterNames))
+        Dim mappingCodeFilter As String = String.Join(" OR ", parameterNames)
         ' ImportProductMappingId <> @ID leaves out the row being saved. A new or cloned record
         ' has ID 0, so every row in the format is compared. There is no DeletedDate condition,
         ' so soft-deleted rows also count as duplicates, which is why the message points to

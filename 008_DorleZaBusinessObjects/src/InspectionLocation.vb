@@ -487,6 +487,7 @@ Public Class InspectionLocation
             Dim value As Integer = CInt(unCheckedValues(pass))
             With fa
                 .ClearFilterParameters()
+                .Id("=") = value
             End With
             If Me.RecordExists(fa) = True Then
                 'entry exists, so remove it

@@ -497,6 +497,7 @@ Public Class InspectionOperator
                     intId = CInt(checkedValues(x))
                     With filterArgs
                         .ClearFilterParameters()
+                        .Id("=") = intId
                     End With
                     If Not (RecordExists(filterArgs)) Then
                         AddNew()
@@ -510,6 +511,7 @@ Public Class InspectionOperator
                     intId = CInt(unCheckedValues(x))
                     With filterArgs
                         .ClearFilterParameters()
+                        .Id("=") = intId
                     End With
                     If RecordExists(filterArgs) Then
                         ' EnforceDelete stays True on this instance afterwards. DeleteRecord's

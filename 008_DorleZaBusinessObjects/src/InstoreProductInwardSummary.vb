@@ -834,9 +834,9 @@ Public Class InstoreProductInwardSummary
         errors = New List(Of IValidateRecordResult)
 
         ' Each rule adds an error and carries on, so every failure is reported together.
-        If (Me.InwardsReceiptId = 0) Then errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Inwards Receipt must be specified."))
-        If (Me.ProductId = 0) Then errors.Add(New ValidateRecordResult("ProductId", "Product must be specified."))
-        If (Me.BatchId = 0) Then errors.Add(New ValidateRecordResult("BatchId", "Batch must be specified."))
+        If (Me.InwardsReceiptId <= 0) Then errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Inwards Receipt must be specified."))
+        If (Me.ProductId <= 0) Then errors.Add(New ValidateRecordResult("ProductId", "Product must be specified."))
+        If (Me.BatchId <= 0) Then errors.Add(New ValidateRecordResult("BatchId", "Batch must be specified."))
         If (Me.HarvestDate = Torvovia.Interfaces.Constants.EmptyDateValue) Then errors.Add(New ValidateRecordResult("HarvestDate", "Harvest Date must be specified."))
         If (Me.PickTypeId = 0) Then errors.Add(New ValidateRecordResult("PickTypeId", "Pick Type must be specified."))
         ' Comparing a Decimal with Nothing compares it with 0. A quantity of exactly zero is

@@ -446,11 +446,15 @@ Public Class InstoreProductPackedSummary
                     Dim valueKey As Integer = checkedValues(i)
                     With filterArgs
                         .ClearFilterParameters()
+                        .InstoreProductInwardSummaryId = parentKeyValue
+                        .PalletLineId = valueKey
 
                         If Not RecordExists(filterArgs) Then
                             ' AddNew replaces mDataRow, so any record loaded on this instance
                             ' before is discarded.
                             AddNew()
+                            InstoreProductInwardSummaryId = parentKeyValue
+                            PalletLineId = valueKey
 
                             ' Stops at the first failed save or delete and returns that result.
                             ' Items handled before it are not undone here.
@@ -466,7 +470,8 @@ Public Class InstoreProductPackedSummary
                     Dim valueKey As Integer = unCheckedValues(i)
                     With filterArgs
                         .ClearFilterParameters()
-                        .Id = valueKey
+                        .InstoreProductInwardSummaryId = parentKeyValue
+                        .PalletLineId = valueKey
 
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays True after this loop, so later DeleteRecord

@@ -424,7 +424,7 @@ Public Class IntendedRunType
                     Dim ids As Integer = CInt(unCheckedValues(i))
                     With filterArgs
                         .ClearFilterParameters()
-
+                        .Id("=") = ids
                     End With
                     If RecordExists(filterArgs) Then
                         EnforceDelete = True    'delete record even if it has children/dependotcies

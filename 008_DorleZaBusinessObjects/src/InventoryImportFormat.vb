@@ -951,13 +951,13 @@ Public Class InventoryImportFormat
                     'Open the record with given ID
                     result = OpenRecord(value)
 
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
-                        Return New MethodResult(IMethodResult.MethodResultStatus.Success)
-                    End If
-
                     'Check if the record with the given ID was present, it was if the result code is Success 
                     If result.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return result
+                    End If
+
+                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                        Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 
                     ' ignoreWarnings is passed as True here, so only errors such as assigned

@@ -743,9 +743,10 @@ Public Class InvoiceConfiguration
             For li As Integer = 0 To checkedValues.Length - 1
                 Dim val As Integer = checkedValues(li)
                 .ClearFilterParameters()
-
+                .InvoiceTypeId() = val
                 If Not RecordExists(filterargs) Then 'No need to save again, record already exists
                     Me.AddNew()
+                    Me.InvoiceTypeId = val
                     Dim result As IMethodResult = Me.SaveRecord(False)
                     If result.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return result
@@ -756,7 +757,7 @@ Public Class InvoiceConfiguration
             For li As Integer = 0 To unCheckedValues.Length - 1
                 Dim val As Integer = unCheckedValues(li)
                 .ClearFilterParameters()
-                .Id = val
+                .InvoiceTypeId() = val
                 If Me.RecordExists(filterargs) Then
                     Me.EnforceDelete = True
                     'Delete Here

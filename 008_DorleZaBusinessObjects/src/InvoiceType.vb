@@ -957,6 +957,9 @@ Public Class InvoiceType
                     ' delete the record; otherwise, physically remove the record
 
                     methodResult = OpenRecord(value)
+                    If methodResult.Result <> IMethodResult.MethodResultStatus.Success Then
+                        Return methodResult
+                    End If
                     If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not (EnforceDelete) Then
                         '---  already deleted so can't be deleted again
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)

@@ -564,15 +564,22 @@ Imports System.ComponentModel.DataAnnotations
       Case Else
         'Check to see whether any record(s) now need to be added to the relevent LookupTable (i.e. based upon the values as passed in: checkedValues() ) 
         Dim nParentObjectId As Integer = parentId
+        Dim bStatusParent As Boolean = (parentObjectTypeName = GetType(ProductStatus).Name)
         Dim mr As IMethodResult
         Dim tmpFilterArgs As New FilterArguments
         With tmpFilterArgs
           Dim i As Integer
           For i = 0 To checkedValues.Length - 1 Step 1
             Dim iValue As Integer = checkedValues(i)
+            Dim nReceiptId As Integer = If(bStatusParent, iValue, nParentObjectId)
+            Dim nStatusId As Integer = If(bStatusParent, nParentObjectId, iValue)
             .ClearFilterParameters()
+            .InwardsReceiptId(Constants.EqualsOperator) = nReceiptId
+            .ProductStatusId(Constants.EqualsOperator) = nStatusId
             If Not RecordExists(tmpFilterArgs) Then
               AddNew()
+              InwardsReceiptId = nReceiptId
+              ProductStatusId = nStatusId
               mr = SaveRecord(False)
               If mr.Result <> IMethodResult.MethodResultStatus.Success Then
                 Return mr
@@ -583,7 +590,8 @@ Imports System.ComponentModel.DataAnnotations
           For J = 0 To unCheckedValues.Length - 1 Step 1
             Dim iValue As Integer = unCheckedValues(J)
             .ClearFilterParameters()
-            .Id = iValue
+            .InwardsReceiptId(Constants.EqualsOperator) = If(bStatusParent, iValue, nParentObjectId)
+            .ProductStatusId(Constants.EqualsOperator) = If(bStatusParent, nParentObjectId, iValue)
             If RecordExists(tmpFilterArgs) Then
               EnforceDelete = True
               mr = DeleteRecordsByFilterArguments(tmpFilterArgs, False, True)

@@ -428,11 +428,15 @@ Public Class InwardsReceiptHandlingUnitSummary
                     For i As Integer = 0 To checkedValues.Length - 1
                         valueId = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .InwardsReceiptId("=") = parentIdValue
+                        .HandlingUnitId("=") = valueId
 
                         recordIsNew = Not RecordExists(args)
                         If recordIsNew Then
                             'New record required
                             Me.AddNew()
+                            Me.InwardsReceiptId = parentIdValue
+                            Me.HandlingUnitId = valueId
 
                             ' Saves for checked values do not broadcast events. The first failure
                             ' ends the loop and returns that result, and earlier saves are not
@@ -447,6 +451,8 @@ Public Class InwardsReceiptHandlingUnitSummary
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         valueId = unCheckedValues(i)
                         .ClearFilterParameters()
+                        .InwardsReceiptId("=") = parentIdValue
+                        .HandlingUnitId("=") = valueId
 
                         recordIsNew = Not RecordExists(args)
                         If Not recordIsNew Then

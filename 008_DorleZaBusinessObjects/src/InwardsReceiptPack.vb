@@ -113,11 +113,13 @@ Public Class InwardsReceiptPack
     ''' </summary>
     Public Function GetDataTableForBulkInsert() As System.Data.DataTable Implements IBulkTransactionClass.GetDataTableForBulkInsert
         ' Clone copies the schema only, with no rows, so the column order follows mDataTableInit
-        ' with InwardsReceiptPackId first. The two database-assigned columns are removed because
+        ' with InwardsReceiptPackId first, except that InwardsReceiptId is moved after PackId so the
+        ' LookupFields follow the id. The two database-assigned columns are removed because
         ' the insert never supplies them.
         Dim bulkInsert As DataTable = Me.CreateDataRow.Table.Clone()
         bulkInsert.Columns.Remove("ConcurTimeStamp")
         bulkInsert.Columns.Remove("CreatedDateTime")
+        bulkInsert.Columns("InwardsReceiptId").SetOrdinal(2)
         Return bulkInsert
     End Function
 

@@ -502,8 +502,12 @@ Public Class InwardsReceiptPackagaingMaterialSummary
             For Each value As Integer In checkedValues
 
                 .ClearFilterParameters()
+                .InwardsReceiptId("=") = keyId
+                .PackagingMaterialId("=") = value
                 If RecordExists(filterArgs) = False Then
                     Me.AddNew()
+                    Me.InwardsReceiptId = keyId
+                    Me.PackagingMaterialId = value
                     keyIdResult = SaveRecord(False)
                     If keyIdResult.Result <> IMethodResult.MethodResultStatus.OK Then
                         Return keyIdResult
@@ -514,6 +518,8 @@ Public Class InwardsReceiptPackagaingMaterialSummary
             'iterate thru the unchecked values array and delete records where possible.
             For Each value As Integer In unCheckedValues
                 .ClearFilterParameters()
+                .InwardsReceiptId("=") = keyId
+                .PackagingMaterialId("=") = value
                 If RecordExists(filterArgs) = True Then
                     Me.EnforceDelete = True
                     keyIdResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

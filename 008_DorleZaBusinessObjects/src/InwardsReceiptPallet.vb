@@ -712,9 +712,13 @@ Imports System.ComponentModel.DataAnnotations
             value = CInt(checkedValues(i))
             'Check if record already exists in the database. If not then do an insert
             args.ClearFilterParameters()
+            args.InwardsReceiptId() = CInt(parentId)
+            args.PalletId() = value
 
             If Not Me.RecordExists(args) Then
                 Me.AddNew()
+                InwardsReceiptId = CInt(parentId)
+                PalletId = value
                 result = SaveRecord(False)
                 ' The first failed insert or delete returns its result. Changes already made in
                 ' earlier passes of the loop are not undone here.
@@ -727,7 +731,8 @@ Imports System.ComponentModel.DataAnnotations
         For i = 0 To unCheckedValues.Length - 1
             value = CInt(unCheckedValues(i))
             args.ClearFilterParameters()
-            args.Id = value
+            args.InwardsReceiptId() = CInt(parentId)
+            args.PalletId() = value
 
             'Check if there is a record to delete
             If Me.RecordExists(args) Then
@@ -852,13 +857,13 @@ Imports System.ComponentModel.DataAnnotations
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         Dim errors As New List(Of IValidateRecordResult)
 
-        ' 0 means no receipt was chosen. Errors are keyed by column name so they can be tied to
+        ' 0 or -1 means no receipt was chosen. Errors are keyed by column name so they can be tied to
         ' the field.
-        If InwardsReceiptId = 0 Then
+        If InwardsReceiptId = 0 OrElse InwardsReceiptId = -1 Then
             errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, String.Format("{0} must be specified.", "Inwards Receipt")))
         End If
 
-        If PalletId = 0 Then
+        If PalletId = 0 OrElse PalletId = -1 Then
             errors.Add(New ValidateRecordResult("PalletId", String.Format("{0} must be specified.", "Pallet")))
         End If
 

@@ -501,8 +501,12 @@ RadPropertyKey(InwardsReceiptPalletSummary.TABLE_NAME, "PalletTypeId"),
                     For i As Integer = 0 To checkedValues.Length - 1
                         value = checkedValues(i)
                         .ClearFilterParameters()
+                        .InwardsReceiptId("=") = parentIdVal
+                        .PalletTypeId("=") = value
                         If Not RecordExists(filterArgs) Then
                             AddNew()
+                            InwardsReceiptId = parentIdVal
+                            PalletTypeId = value
                             Dim mrSave As IMethodResult = SaveRecord(False)
                             If mrSave.Result <> IMethodResult.MethodResultStatus.Success Then Return mrSave
                         End If
@@ -510,7 +514,8 @@ RadPropertyKey(InwardsReceiptPalletSummary.TABLE_NAME, "PalletTypeId"),
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         value = unCheckedValues(i)
                         .ClearFilterParameters()
-                        .Id("=") = value
+                        .InwardsReceiptId("=") = parentIdVal
+                        .PalletTypeId("=") = value
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim mrDel As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -527,6 +527,7 @@ Public Class InwardsReceiptStatus
 					For i As Integer = 0 To checkedValues.Length - 1
             Dim addPrimaryKeyValue As Integer = CType(checkedValues(i), Integer)  'Add PrimaryKeyId record if it doesnt already exist
             .ClearFilterParameters()
+            .Id() = addPrimaryKeyValue
             If Me.RecordExists(filterArgs) = False Then
               Me.AddNew()
               Dim methodResult As IMethodResult = Me.SaveRecord(False)

@@ -605,6 +605,7 @@ Public Class ItemBrand
 					For i As Integer = 0 To checkedValues.Length - 1
 						Dim val As Integer = CInt(checkedValues(i))
 						.ClearFilterParameters()
+						.Id = val
 						If Not Me.RecordExists(filterArgs) Then
 							Me.AddNew()
 							Dim saveResult As IMethodResult = Me.SaveRecord(False)

@@ -404,6 +404,7 @@ Imports DorleZa.RegistryWrappers
                     Dim BrandSizeId As Integer = CInt(unCheckedValues(i))
                     With filterArg
                         .ClearFilterParameters()
+                        .Id = BrandSizeId
                     End With
 
                     'If the record exists then delete it (Bypass soft delete process if there is one):

@@ -711,6 +711,7 @@ Imports Torvovia.Interfaces
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim getId As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = getId
 
                         If RecordExists(filterArgs) = False Then
                             Me.AddNew()

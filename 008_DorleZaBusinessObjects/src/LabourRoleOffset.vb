@@ -805,7 +805,7 @@ Public Class LabourRoleOffset
             Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
-            ' Only SqlExceptions with this error code are worded as a foreign-key conflict. Every
+            ' Only SqlExceptions with this error number are worded as a foreign-key conflict. Every
             ' other failure gets the generic prefix plus the exception's message.
             If TypeOf ex Is SqlClient.SqlException AndAlso DirectCast(ex, SqlClient.SqlException).Number = 547 Then
                 Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)

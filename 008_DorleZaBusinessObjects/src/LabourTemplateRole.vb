@@ -640,8 +640,12 @@ Public Class LabourTemplateRole
 			For i = 0 To checkedValues.Length - 1
 				Dim checkedValue As Integer = CInt(checkedValues(i))
 				.ClearFilterParameters()
+				.LabourTemplateId("=") = parentIdValue
+				.LabourRoleId("=") = checkedValue
 				If Me.RecordExists(filterArgs) = False Then
 					AddNew()
+					Me.LabourTemplateId = parentIdValue
+					Me.LabourRoleId = checkedValue
 					Dim retMessage = Me.SaveRecord(broadCastEvents:=False)
 					If retMessage.Result <> IMethodResult.MethodResultStatus.Success Then
 						Return retMessage
@@ -652,7 +656,8 @@ Public Class LabourTemplateRole
 			For i = 0 To unCheckedValues.Length - 1
 				Dim checkedValue As Integer = CInt(unCheckedValues(i))
 				.ClearFilterParameters()
-				.Id = checkedValue
+				.LabourTemplateId("=") = parentIdValue
+				.LabourRoleId("=") = checkedValue
 				If Me.RecordExists(filterArgs) Then
 					EnforceDelete = True
 					Dim retMessage = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -892,12 +897,12 @@ Public Class LabourTemplateRole
 			Dim message As IMethodResult
 			message = Me.OpenRecord(value)
 
+			If message.Result <> IMethodResult.MethodResultStatus.Success Then Return message
+
 			If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
 				'deleted objects don't have to be deleted again
 				Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 			End If
-
-			If message.Result <> IMethodResult.MethodResultStatus.Success Then Return message
 
 
 			' Warnings are ignored here regardless of ignoreWarnings, so only errors from

@@ -470,6 +470,7 @@ Public Class Levy
                         Dim optionId As Integer = CInt(checkedValues(i))
 
                         .ClearFilterParameters()
+                        .Id("=") = optionId
                         If Not Me.RecordExists(filterArgs) Then
                             Me.AddNew()
 

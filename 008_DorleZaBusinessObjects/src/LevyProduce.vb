@@ -512,9 +512,13 @@ System.ComponentModel.DataAnnotations.UIHint("HiddenInput")>
 					For iLoop = 0 To iLen
 						Dim iValue As Integer = CInt(checkedValues(iLoop))
 						.ClearFilterParameters()
+						.LevyId() = iParentId
+						.ProduceId() = iValue
 						' Not member of role -> member of role
 						If Not Me.RecordExists(filterArgs) Then
 							Me.AddNew()
+							Me.LevyId = iParentId
+							Me.ProduceId = iValue
 							res = Me.SaveRecord(False)
 							If res.Result <> IMethodResult.MethodResultStatus.Success Then
 								Return res
@@ -527,7 +531,8 @@ System.ComponentModel.DataAnnotations.UIHint("HiddenInput")>
 						Dim iValue As Integer = CInt(unCheckedValues(iLoop))
 						' Member of role -> not member of role
 						.ClearFilterParameters()
-						.Id = iValue
+						.LevyId() = iParentId
+						.ProduceId() = iValue
 						If Me.RecordExists(filterArgs) Then
 							Me.EnforceDelete = True
 							res = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -689,6 +694,9 @@ System.ComponentModel.DataAnnotations.UIHint("HiddenInput")>
 					Dim res As IMethodResult
 
 					res = OpenRecord(value)
+					If res.Result <> IMethodResult.MethodResultStatus.Success Then
+						Return res
+					End If
 					' The server date is used so that the client clock plays no part. A
 					' DeletedDate earlier than the server date counts as already deleted, and
 					' the call succeeds without touching the row unless EnforceDelete is set.
@@ -696,9 +704,6 @@ System.ComponentModel.DataAnnotations.UIHint("HiddenInput")>
 						Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 						' In this case we are just skipping deleting the record because
 						' it is actually deleted already. We do this when importing data
-					End If
-					If res.Result <> IMethodResult.MethodResultStatus.Success Then
-						Return res
 					End If
 
 					' Warnings are always ignored here. Only an error message from

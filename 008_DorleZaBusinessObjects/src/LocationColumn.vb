@@ -451,6 +451,7 @@ Public Class LocationColumn
                         checkedValue = CType(checkedValues(i), Integer)
 
                         .ClearFilterParameters()
+                        .Id("=") = checkedValue
 
                         If Not RecordExists(filterArpdv) Then
                             AddNew()

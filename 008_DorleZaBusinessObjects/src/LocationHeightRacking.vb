@@ -594,6 +594,7 @@ Partial Public Class LocationHeightRacking
                         Dim iId As Integer = CInt(checkedValues(iche))
 
                         .ClearFilterParameters()
+                        .Id = iId
                         If Not RecordExists(filterArgs) Then
                             Me.AddNew()
 

@@ -1327,6 +1327,9 @@ WHERE LocationRoom.FacilityId = {0} AND LocationRoom.DeletedDate > GetDate()
             vbCrLf & ", CASE WHEN LocationRoom.IsCoolstoreMapRoom = 1 THEN ISNULL(LocationRoom.LocationRoomCode + ' - ' + LocationRoomArea.LocationRoomAreaCode, LocationRoom.LocationRoomCode)  ELSE LocationRoom.LocationRoomCode END AS LocationRoomCode" & _
             vbCrLf & "FROM LocationRoom LEFT OUTER JOIN" & _
              vbCrLf & " LocationRoomArea ON LocationRoom.LocationRoomId = LocationRoomArea.LocationRoomId"
+                Else
+                    groupBy = " GROUP BY LocationRoom.LocationRoomId" & _
+                              vbCrLf & ", LocationRoom.LocationRoomCode"
                 End If
 
                 If filterArgs Is Nothing Then filterArgs = New LocationRoom.FilterArguments
@@ -2160,8 +2163,10 @@ WHERE LocationRoom.FacilityId = {0} AND LocationRoom.DeletedDate > GetDate()
                 rowsAffected = mDb.ExecuteNonQuery(updateCommand)
             End If
 
-            ' A count above one becomes an error message and False. A count of zero is not
-            ' checked, so it returns True.
+            ' A count of zero or above one becomes an error message and False.
+            If rowsAffected = 0 Then
+                Throw New Exception(String.Format("Pallet: {0} was not found.", palletnumber))
+            End If
             If rowsAffected > 1 Then
                 Throw New Exception(String.Format("Unexpeded number of rows updated. Number of rows: {0}.", rowsAffected))
             End If
@@ -2262,7 +2267,7 @@ WHERE LocationRoom.FacilityId = {0} AND LocationRoom.DeletedDate > GetDate()
             mDb.AddInParameter(sqlCommand, "@RowCode", DbType.String, rowCode)
             mDb.AddInParameter(sqlCommand, "@ColumnCode", DbType.String, columnCode)
 
-            Dim dat As DataTable = Data.ExecuteDataTable(mSysArgs, sqlCommand)
+            Dim dat As DataTable = Data.ExecuteDataTable(mSysArgs, trans, sqlCommand)
 
             If dat.Rows.Count > 0 Then
                 For index As Integer = 1 To dat.Rows.Count

@@ -529,7 +529,7 @@ Public Class LocationRoomArea
                 If Not HasChanges Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
                 Try
-                    Dim dbCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
+                    Using dbCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
 
                     ' Zero rows affected means the id was not found or the timestamp no longer
                     ' matched. ReOpenRequired tells the caller the in-memory copy is stale.
@@ -560,6 +560,7 @@ Public Class LocationRoomArea
                     OldId = ID
                     mbIsNew = False
                     mrOK.Result = IMethodResult.MethodResultStatus.Successful
+                    End Using
                 Catch ex As Exception
                     mrOK = New MethodResult("Error Saving Location Room Area", ex)
                 End Try

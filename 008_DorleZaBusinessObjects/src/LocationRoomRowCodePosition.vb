@@ -546,7 +546,7 @@ Public Class LocationRoomRowCodePosition
                 ' stale record is still reported even when nothing was edited.
                 If Not Me.HasChanges Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
-                Dim cmdSave As DbCommand
+                Dim cmdSave As DbCommand = Nothing
 
                 Try
                     ' Create SQL Insert/Update String
@@ -577,6 +577,8 @@ Public Class LocationRoomRowCodePosition
                     ' mbIsNew is still True after a failed insert, so a retry inserts again rather
                     ' than updating.
                     meth = New MethodResult("Error Saving Location Room Row Code Position", ex)
+                Finally
+                    If cmdSave IsNot Nothing Then cmdSave.Dispose()
                 End Try
                 methRes = meth
 

@@ -1670,7 +1670,7 @@ Public Class LocationRow
 
       Return FetchListForComboControl(filterArgs, commandText, whereSql, selectSql, groupBySql)
     Catch ex As Exception
-      Return New DataTable
+      Throw
     End Try
   End Function
 #End Region 'Methods

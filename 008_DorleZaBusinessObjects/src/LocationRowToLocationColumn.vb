@@ -585,10 +585,14 @@ Public Class LocationRowToLocationColumn
                     For LocationRowToLocationColumnId = 0 To checkedValues.Length - 1
                         Dim childId As Integer = CInt(checkedValues(LocationRowToLocationColumnId))
                         .ClearFilterParameters()
+                        .LocationRowId("=") = myParentId
+                        .LocationColumnId("=") = childId
                         If Not Me.RecordExists(myDbFilter) Then
                             ' Insert Row
 
                             Me.AddNew()
+                            Me.LocationRowId = myParentId
+                            Me.LocationColumnId = childId
                             Dim saveRes As IMethodResult = Me.SaveRecord(False)
                             If saveRes.Result <> IMethodResult.MethodResultStatus.Successful Then Return saveRes
                         End If

@@ -1079,7 +1079,7 @@ Partial Public Class CreditNote
 
 				nReturnValue = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, nReturnValue.ErrorMessage) Then
-					If broadCastEvents Then BroadCast(IObjectEvents.zalbeRexAction.Delete, ID)
+					If broadCastEvents Then BroadCast(IObjectEvents.zalbeRexAction.Delete, value)
 					nReturnValue.Result = IMethodResult.MethodResultStatus.Successful
 				Else
 					nReturnValue.Result = IMethodResult.MethodResultStatus.DataAccessException

@@ -554,7 +554,7 @@ Public Class FreshPlatformReportType
             Case ISystemArguments.ClientTypeIndex.Wcf, ISystemArguments.ClientTypeIndex.ClientLoopback
                 Dim methodResult As IMethodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
-                    If broadCastEvents Then BroadCast(IObjectEvents.zalbeRexAction.ObjectDeleted, Me.ID)
+                    If broadCastEvents Then BroadCast(IObjectEvents.zalbeRexAction.ObjectDeleted, value)
                     methodResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     methodResult.Result = IMethodResult.MethodResultStatus.Failed

@@ -798,7 +798,7 @@ Public Class PackrunInstructions
 
                 Dim rsp = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, rsp.ErrorMessage) Then
-                    If broadCastEvents Then BroadCast(IObjectEvents.zalbeRexAction.cbwDelete, Me.ID)
+                    If broadCastEvents Then BroadCast(IObjectEvents.zalbeRexAction.cbwDelete, value)
                     rsp.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     rsp.Result = IMethodResult.MethodResultStatus.ServerSuppliedError

@@ -725,7 +725,7 @@ Public Class PackrunPackaging
                 Dim deleteResult As Torvovia.Interfaces.IMethodResult = New Torvovia.Core.MethodResult
                 With deleteResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
-                        If broadCastEvents Then BroadCast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        If broadCastEvents Then BroadCast(IObjectEvents.zalbeRexAction.Delete, value)
                         .Result = IMethodResult.MethodResultStatus.Success
                     Else
                         .Result = IMethodResult.MethodResultStatus.Failure

@@ -388,7 +388,9 @@ Public Class EmailForm
             End With
 
             'Send the email
-            AppUser.CreateSmtpSender().Send(mMessage)
+            Using smtpClient = AppUser.CreateSmtpSender()
+                smtpClient.Send(mMessage)
+            End Using
             ' This is reached only if Send returns without throwing. Errors are shown, and the
             ' method returns False.
             Return True

@@ -174,7 +174,9 @@ Public Class RenreLorSchedule
 
 
             Try
-                CreateSMTPClientForScheduling(myAppRegistry).Send(mail)
+                Using smtpClient = CreateSMTPClientForScheduling(myAppRegistry)
+                    smtpClient.Send(mail)
+                End Using
             Finally
                 ' Disposing the message also disposes its attachment, which releases the file
                 ' so the caller's Finally can delete it.

@@ -185,6 +185,7 @@ Public Class EvvazoScale
                 ' we have an Chr(13) char , analyze the complete Data
                 '
                 value = DataBuffer & value
+                DataBuffer = String.Empty
             Else
                 '
                 ' No Chr(13) Data , keep loading stuff in the Data buffer 

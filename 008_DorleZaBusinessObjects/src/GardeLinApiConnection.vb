@@ -587,6 +587,7 @@ End Function
                    Next
                    For Each myItem As Integer In unCheckedValues
                        .ClearFilterParameters()
+                       .Id("=") = myItem
                        If Me.RecordExists(filterArgs) = True Then
                            Me.EnforceDelete = True
                            Dim _deleteResult As Torvovia.Interfaces.IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, broadCastEvents:=False, ignoreWarnings:=True)

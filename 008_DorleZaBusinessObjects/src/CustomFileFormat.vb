@@ -940,6 +940,7 @@ Public Class CustomFileFormat
                     'Delete any records in UnCheckedValues that do exist
                     For Each value As Integer In unCheckedValues
                         .ClearFilterParameters()
+                        .Id("=") = value
                         If RecordExists(myFilterArgs) Then
                             EnforceDelete = True
                             Dim result As IMethodResult = DeleteRecordsByFilterArguments(myFilterArgs, False, True)

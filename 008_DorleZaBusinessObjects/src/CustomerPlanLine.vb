@@ -1059,6 +1059,7 @@ Public Class CustomerPlanLine
                     ' Delete removed links
                     For Each parentIsoItemId As Integer In unCheckedValues
                         .ClearFilterParameters()
+                        .Id("=") = parentIsoItemId
                         If RecordExists(filterArgs) Then
                             ' Force a delete
                             EnforceDelete = True

@@ -821,6 +821,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                     Next
                     For Each iteam As Integer In unCheckedValues
                         .ClearFilterParameters()
+                        .Id("=") = iteam
                         If RecordExists(filter) Then
                             Dim mrLine As IMethodResult
                             EnforceDelete = True

@@ -912,6 +912,7 @@ Public Class Entity
                     With filterArgs
 
                         .ClearFilterParameters()
+                        .Id("=") = idUnChecked
 
                     End With
 

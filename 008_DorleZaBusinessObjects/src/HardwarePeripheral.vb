@@ -679,6 +679,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             'Collection items that are no longer required need to be deleted
             For Each uncheckedValue As Integer In unCheckedValues
                 .ClearFilterParameters()
+                .Id = uncheckedValue
                 If Me.RecordExists(filterArgs) Then
                     'The record exists so delete it
                     Me.EnforceDelete = True

@@ -703,6 +703,7 @@ Public Class InwardsBinLine
                     For Each nextId In unCheckedValues
                         key = nextId
                         .ClearFilterParameters()
+                        .Id("=") = key
                         ' Only attempt to delete the record if it exists
                         If RecordExists(FilterArgs) Then
                             ' EnforceDelete stays True on this instance after the loop. Later

@@ -626,6 +626,7 @@ Public Class MarketStoreTaxInvoiceFormat
 					For i As Integer = 0 To unCheckedValues.Length - 1
 						Dim idChild As Integer = CInt(unCheckedValues(i))
 						.ClearFilterParameters	'by Default, filters DELETE records out; but this default can be turned OFF.
+						.Id("=") = idChild
 						If Me.RecordExists(filterArgs) Then
 							' EnforceDelete stays True on this instance after the loop ends.
 							Me.EnforceDelete = True

@@ -897,6 +897,7 @@ ReOpenRequired = False
                     i = CType(unCheckedValues(x), Integer)
                     With objListNew
                         .ClearFilterParameters()
+                        .Id("=") = i
 
                     End With
 

@@ -438,6 +438,7 @@ Public Class OfflineReceiptSyncStatus
 
                     For Each selectedId In unCheckedValues
                         .ClearFilterParameters()
+                        .Id("=") = selectedId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays True on this instance after the loop, so
                             ' later DeleteRecord calls on it skip the already-deleted

@@ -703,6 +703,7 @@ Public Class PackJobPalletIndicator
                         Dim value As Integer = unCheckedObject
                         ' deleted
                         .ClearFilterParameters()
+                        .Id("=") = value
                         If RecordExists(filterArgs) Then
                             ' This stays True on this instance after the loop, so a later delete
                             ' call on the same object also runs enforced.

@@ -1215,6 +1215,7 @@ Public Class PackagingMaterial
 
                     With filterArgs
                         .ClearFilterParameters()
+                        .Id("=") = intCheckedValue
                     End With
                     If RecordExists(filterArgs) Then
                         EnforceDelete = True

@@ -476,6 +476,7 @@ Public Class PackagingMaterialSet
 
                         ' Check if the record already Exists
                         .ClearFilterParameters()
+                        .Id("=") = itemId
 
                         If RecordExists(FilterArgs) Then
                             ' Delete Here for each unchecked value Id where the record does exist

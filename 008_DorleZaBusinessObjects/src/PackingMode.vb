@@ -436,6 +436,7 @@ Public Class PackingMode
 
             For Each unCheckedValue As Integer In unCheckedValues
                 .ClearFilterParameters()
+                .Id("=") = unCheckedValue
 
                 If RecordExists(args) Then
                     Me.EnforceDelete = True

@@ -327,6 +327,7 @@ Partial Public Class Packrun
 				For index As Integer = 0 To unCheckedValues.Length - 1
 					Dim myUnCheckedValue As Integer = CInt(unCheckedValues(index))
 					.ClearFilterParameters
+					.Id("=") = myUnCheckedValue
 					If RecordExists(filterArgs) Then
 						EnforceDelete = True
 						methodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

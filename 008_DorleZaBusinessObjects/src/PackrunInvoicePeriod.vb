@@ -1229,6 +1229,7 @@ Partial Public Class PackrunInvoicePeriod
             'Delete record into the 'IN' table if it exists.
             With (filterArgs)
                 .ClearFilterParameters()
+                .Id("=") = lute
             End With
             If RecordExists(filterArgs) = True Then
                 Me.EnforceDelete = True

@@ -664,6 +664,7 @@ Public Class PackrunProductRate
                 For Each nValue As Integer In unCheckedValues
                     With myFilterArgs
                         .ClearFilterParameters()
+                        .Id("=") = nValue
                     End With
 
                     If RecordExists(myFilterArgs) Then

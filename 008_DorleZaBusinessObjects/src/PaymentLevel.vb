@@ -595,6 +595,7 @@ Required(ErrorMessage:="Code is required")> Public Property PaymentLevelCode As 
                     Dim childId As Integer = unCheckedValues(i)
                     With filterArgs
                         .ClearFilterParameters()
+                        .Id("=") = childId
 
                     End With
 

@@ -430,6 +430,7 @@ Public Class PaymentPoolGrade
             'Remove any out of date records...
             For Each otherId As Integer In unCheckedValues
                 .ClearFilterParameters()
+                .Id("=") = otherId
 
                 If RecordExists(resultArgs) = True Then
                     ' Record exists then should be deleted

@@ -644,6 +644,7 @@ Public Class Picker
                         Dim valueId As Integer = CInt(unCheckedValues(i))
                         With filterArgs
                             .ClearFilterParameters()
+                            .Id("=") = valueId
                         End With
 
                         If RecordExists(filterArgs) Then

@@ -737,6 +737,7 @@ Public Class ProductCodeAttributeType
 												'Check that the record is on the database
 
 												.ClearFilterParameters()
+												.Id("=") = unSelectedId
 
 												If RecordExists(filterArgs) = True Then
 

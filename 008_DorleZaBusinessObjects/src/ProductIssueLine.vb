@@ -667,6 +667,7 @@ Public Class ProductIssueLine
                     For idx = 0 To unCheckedValues.Length - 1
                         Dim FoundId As Integer = CType(unCheckedValues(idx), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = FoundId
                         RecordFound = Me.RecordExists(filterArgs)
                         If RecordFound Then
                             Dim DeleteResult As IMethodResult

@@ -632,6 +632,7 @@ Public Class ProductRecall
 
                     For Each unCheckId As Integer In unCheckedValues
                         .ClearFilterParameters()
+                        .Id("=") = unCheckId
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             result = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -994,6 +994,7 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
         id = CInt(value)
 
         filterArgs.ClearFilterParameters()
+        filterArgs.ID("=") = id
 
         If RecordExists(filterArgs) Then
           EnforceDelete = True

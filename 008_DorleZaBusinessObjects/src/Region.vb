@@ -595,6 +595,7 @@ Public Class Region
 				' Delete un-referenced records
 				For Each value As Integer In unCheckedValues
 					myFilter.ClearFilterParameters()
+					myFilter.Id("=") = value
 
 					If Me.RecordExists(CType(filterArgs, IFilterArguments)) Then
 						Me.EnforceDelete = True

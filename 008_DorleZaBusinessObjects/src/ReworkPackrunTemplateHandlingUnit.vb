@@ -462,6 +462,7 @@ Public Class ReworkPackrunTemplateHandlingUnit
 
         For Each id As Integer In unCheckedValues
             fp.ClearFilterParameters()
+            fp.Id("=") = id
             If RecordExists(filterArgs) Then
                 ' EnforceDelete stays True on this instance after the loop. Later deletes through
                 ' it skip the already-deleted shortcut, and GetDeleteFilterArguments clears the

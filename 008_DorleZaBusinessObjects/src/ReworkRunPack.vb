@@ -700,6 +700,7 @@ Public Class ReworkRunPack
 					For Each childId In unCheckedValues
 						Dim intChildId As Integer = CInt(childId)
 						.ClearFilterParameters()
+						.Id("=") = intChildId
 						
 			            If RecordExists(filterArgs) Then
 			            	' EnforceDelete stays True on this instance after the loop ends,

@@ -728,9 +728,13 @@ Public Class SecurityGroupFunctionality
                     ' convert throws InvalidCastException.
                     For Each functionalityIdFilterArg In checkedValues
                         .ClearFilterParameters()
+                        .SecurityGroupId("=") = primaryKeyValue
+                        .FunctionalityId("=") = functionalityIdFilterArg
 
                         If Not RecordExists(typedFilterArgs) Then
                             AddNew()
+                            SecurityGroupId = primaryKeyValue
+                            FunctionalityId = functionalityIdFilterArg
                             ' Events are not broadcast for each item. The first failing save
                             ' stops the loop and its result is returned, while rows saved
                             ' before it stay saved unless mDbTransaction is rolled back.
@@ -743,6 +747,8 @@ Public Class SecurityGroupFunctionality
 
                     For Each functionalityIdFilterArg In unCheckedValues
                         .ClearFilterParameters()
+                        .SecurityGroupId("=") = primaryKeyValue
+                        .FunctionalityId("=") = functionalityIdFilterArg
 
                         If RecordExists(typedFilterArgs) Then
                             ' EnforceDelete stays True on this instance after the loop. Later

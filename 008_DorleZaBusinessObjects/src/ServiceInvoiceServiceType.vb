@@ -722,6 +722,7 @@ Imports System.Runtime.Serialization
                     Dim id As Integer = CInt(unCheckedValues.GetValue(i))
                     With filterArgsCriteria
                         .ClearFilterParameters()
+                        .Id("=") = id
                     End With
 
                     If Me.RecordExists(filterArgs) Then

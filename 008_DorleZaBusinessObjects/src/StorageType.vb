@@ -552,6 +552,7 @@ Partial Public Class StorageType
 
             'Delete unselected records
             .ClearFilterParameters()
+            .Id("=") = SaveChildId
             If (RecordExists(filterArgs)) Then
               'Delete the filtered record/s
               EnforceDelete = True

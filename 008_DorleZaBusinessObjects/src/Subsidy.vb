@@ -679,6 +679,7 @@ Imports System.Reflection
                     For idx = 0 To (unCheckedValues.Length - 1)
                         iValue = CType(unCheckedValues(idx), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = iValue
                         ' If the record exists .. delete it
                         If (RecordExists(args) = True) Then
                             EnforceDelete = True

@@ -490,6 +490,7 @@ Public Class TemperatureType
 					'For each unchecked value that _does_ exist delete it
 					For Each unCheckedId As Int32 In unCheckedValues
 						.ClearFilterParameters()
+						.Id("=") = unCheckedId
 						If RecordExists(filterArgs) Then
 							EnforceDelete = True
 							Dim result = DeleteRecordsByFilterArguments(filterArgs, False, True)

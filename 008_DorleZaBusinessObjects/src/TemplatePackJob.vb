@@ -1759,6 +1759,7 @@ Partial Public Class TemplatePackJob
             Dim uncheckedValue As Int32 = CInt(unCheckedValues(i))
             With filterArgs
                 .ClearFilterParameters()
+                .Id("=") = uncheckedValue
             End With
             'Check if the combination has already been saved.
             If RecordExists(filterArgs) Then

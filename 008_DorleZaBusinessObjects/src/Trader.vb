@@ -628,6 +628,7 @@ Public Class Trader
         Dim unCheckedId As Integer = CInt(unCheckedValues(i))
 
         .ClearFilterParameters()
+        .Id("=") = unCheckedId
 
         'Remove records
         If (RecordExists(filterArgs)) Then

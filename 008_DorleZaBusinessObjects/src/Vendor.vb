@@ -489,6 +489,7 @@ Public Class Vendor
             Next
             For Each val In unCheckedValues
                 .ClearFilterParameters()
+                .Id("=") = val
                 If Me.RecordExists(args) Then
                     'Must enforce delete to actually remove the record.
                     Me.EnforceDelete = True

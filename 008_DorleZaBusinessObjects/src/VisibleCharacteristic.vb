@@ -674,6 +674,7 @@ Public Class VisibleCharacteristic
                     'Delete records which have now been reset
                     For Each obj In unCheckedValues
                         .ClearFilterParameters()
+                        .Id("=") = obj
 
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays True on this instance after the loop ends.

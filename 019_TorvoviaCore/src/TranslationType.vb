@@ -505,6 +505,7 @@ Partial Public Class TranslationType
 
                     For Each objectId In unCheckedValues
                         .ClearFilterParameters()
+                        .Id("=") = objectId
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim result As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

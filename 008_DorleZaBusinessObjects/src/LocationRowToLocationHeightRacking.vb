@@ -426,6 +426,8 @@ Imports Torvovia.Interfaces
                     For checkValuesIndex = 0 To checkedValues.Length - 1
                         chkId = checkedValues(checkValuesIndex)
                         .ClearFilterParameters()
+                        .LocationRowId = mainId
+                        .LocationHeightRackingId = chkId
                         If RecordExists(filter) Then
                             '
                             ' Record already exists
@@ -433,6 +435,8 @@ Imports Torvovia.Interfaces
                             Continue For
                         End If
                         Me.AddNew()
+                        Me.LocationRowId = mainId
+                        Me.LocationHeightRackingId = chkId
                         ' Events are not broadcast for each row. The first failed save stops
                         ' the loop, and rows saved before it stay saved.
                         Dim mr As IMethodResult = SaveRecord(False)

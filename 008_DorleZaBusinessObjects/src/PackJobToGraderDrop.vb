@@ -591,11 +591,15 @@ Inherits BaseBusinessClass
 
                   iValue = CType(checkedValues(i), Integer)
                   .ClearFilterParameters()
+                  .PackJobId("=") = iParentId
+                  .GraderDropId("=") = iValue
 
                   If RecordExists(filter) = False Then
 
                      ' Insert the record
                      AddNew()
+                     PackJobId = iParentId
+                     GraderDropId = iValue
 
                      ' Save this record
                      result = SaveRecord(False)

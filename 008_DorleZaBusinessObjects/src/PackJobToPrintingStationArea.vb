@@ -554,11 +554,15 @@ Public Class PackJobToPrintingStationArea
                     Dim addId = CInt(checkedValues(counter))
                     With fa
                         .ClearFilterParameters()
+                        .PackJobId() = parentKeyId
+                        .PrintingStationAreaId() = addId
 
                         If RecordExists(fa) = False Then
 
                             'do add
                             AddNew()
+                            PackJobId = parentKeyId
+                            PrintingStationAreaId = addId
 
                             Dim ret As IMethodResult = SaveRecord(False)
                             If ret.Result <> IMethodResult.MethodResultStatus.Complete Then

@@ -656,9 +656,13 @@ Public Class PackagingPurchaseOrdersToPackagingMaterial
                     Dim value As Integer
                     For Each value In checkedValues
                         .ClearFilterParameters()
+                        .PackagingPurchaseOrderId = intOptionalArgument
+                        .PackagingMaterialId = value
 
                         If Not RecordExists(filterArgs) Then
                             AddNew()
+                            PackagingPurchaseOrderId = intOptionalArgument
+                            PackagingMaterialId = value
                             'Save the new values
                             result = SaveRecord(False)
                             If (result.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success) Then
@@ -669,6 +673,8 @@ Public Class PackagingPurchaseOrdersToPackagingMaterial
 
                     For Each value In unCheckedValues
                         .ClearFilterParameters()
+                        .PackagingPurchaseOrderId = intOptionalArgument
+                        .PackagingMaterialId = value
 
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True

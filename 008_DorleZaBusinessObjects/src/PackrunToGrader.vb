@@ -570,10 +570,16 @@ Public Class PackrunToGrader
             For i = 0 To checkedValues.Length - 1
                 Dim childValue As Integer = checkedValues(i)
                 .ClearFilterParameters()
+                If parentObjectTypeName IsNot Nothing AndAlso parentObjectTypeName.EndsWith(GetType(Grader).Name) Then
+                    .GraderId = parID : .PackrunId = childValue
+                Else
+                    .PackrunId = parID : .GraderId = childValue
+                End If
                 If Not RecordExists(filterArgs) Then
                     ' AddNew replaces mDataRow, so any record this object held before the call is
                     ' discarded at the first checked item.
                     AddNew()
+                    PackrunId = .PackrunId : GraderId = .GraderId
 
                     Dim r As IMethodResult = SaveRecord(False)
                     If r.Result <> IMethodResult.MethodResultStatus.Success Then

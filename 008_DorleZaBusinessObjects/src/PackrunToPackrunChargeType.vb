@@ -421,8 +421,12 @@ Imports System.Runtime.Serialization
             For intCount As Integer = 0 To checkedValues.Length - 1
                 Dim loc_Id As Integer = CInt(checkedValues(intCount))
                 .ClearFilterParameters()
+                .PackrunId = parentRecordId
+                .PackrunChargeTypeId = loc_Id
                 If Not RecordExists(loc_CheckedArgs) Then
                     AddNew()
+                    PackrunId = parentRecordId
+                    PackrunChargeTypeId = loc_Id
                     Dim methodResult As IMethodResult = SaveRecord(False)
                     ' The loop stops at the first failure and returns that result. Rows
                     ' already saved in earlier passes stay saved.

@@ -515,8 +515,12 @@ Imports System.Text
                 Dim checkedId As Integer = checkedValues(Item)
                 ' Also, if some action occured which caused all children to be deleted, we'd go crazy creating new record here.
                 .ClearFilterParameters()
+                .PalletId = parentPalletId
+                .PalletIndicatorId = checkedId
                 If Not RecordExists(filterArgs) Then
                     AddNew()
+                    PalletId = parentPalletId
+                    PalletIndicatorId = checkedId
                     Dim mr As IMethodResult = SaveRecord(False)
                     If mr.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return mr

@@ -473,8 +473,12 @@ Public Class PaymentPoolToPaymentPoolPivotOption
           For i As Integer = 0 To checkedValues.Length - 1
             Dim iFilterValue As Integer = CInt(checkedValues(i))
             .ClearFilterParameters()
+            .PaymentPoolId("=") = iParentId
+            .PaymentPoolPivotOptionId("=") = iFilterValue
             If Not RecordExists(datFilterArgs) Then
               Me.AddNew()
+              Me.PaymentPoolId = iParentId
+              Me.PaymentPoolPivotOptionId = iFilterValue
               Dim oRes As Torvovia.Interfaces.IMethodResult = Me.SaveRecord(False)
               If oRes.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
                 Return oRes

@@ -622,8 +622,12 @@ Public Class ProductCodeAttributeToMask
                     For i = 0 To checkedValues.Length - 1
                         Dim selectId As Integer = CType(checkedValues(i), Integer)
                         .ClearFilterParameters()
+                        .ProductCodeMaskId("=") = id
+                        .ProductCodeAttributeId("=") = selectId
                         If RecordExists(filterArgs) = False Then
                             AddNew()
+                            ProductCodeMaskId = id
+                            ProductCodeAttributeId = selectId
                             Dim result = SaveRecord(False)
                             If result.Result <> IMethodResult.MethodResultStatus.Success Then
                                 Return result

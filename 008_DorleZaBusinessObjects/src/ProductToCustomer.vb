@@ -801,8 +801,14 @@ Partial Public Class ProductToCustomer
             For index As Integer = 0 To checkedValues.Length - 1
                 Dim currentId As Integer = CInt(checkedValues(index))
                 .ClearFilterParameters()
+                If parentObjectTypeName IsNot Nothing AndAlso parentObjectTypeName.EndsWith(GetType(Customer).Name) Then
+                    .CustomerId("=") = iParentId : .ProductId("=") = currentId
+                Else
+                    .ProductId("=") = iParentId : .CustomerId("=") = currentId
+                End If
                 If Not RecordExists(filterArgs) Then
                     AddNew()
+                    ProductId = .ProductId : CustomerId = .CustomerId
                     returnValue = SaveRecord(False)       ' Don't broadcast
                     If returnValue.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return returnValue

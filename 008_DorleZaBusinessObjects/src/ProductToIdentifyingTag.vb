@@ -473,8 +473,12 @@ Public Class ProductToIdentifyingTag
           For iIndex As Integer = 0 To checkedValues.Length - 1
             Dim value As Integer = CInt(checkedValues(iIndex))
             .ClearFilterParameters()
+            .ProductId() = parentIdValue
+            .IdentifyingTagId() = value
             If Not RecordExists(oFilterArgs) Then
               AddNew()
+              ProductId = parentIdValue
+              IdentifyingTagId = value
               result1 = SaveRecord(False)
               If result1.Result <> IMethodResult.MethodResultStatus.Successful Then
                 Return result1

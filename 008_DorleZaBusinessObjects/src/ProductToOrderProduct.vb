@@ -617,8 +617,12 @@ Public Class ProductToOrderProduct
        For i As Integer = 0 To CInt(checkedValues.Length - 1)
          Dim id As Integer = CInt(checkedValues(i))
          .ClearFilterParameters()
+         .ProductId = intParentId
+         .OrderProductId = id
          If RecordExists(args) = False Then
            AddNew()
+           ProductId = intParentId
+           OrderProductId = id
            Dim r As IMethodResult = SaveRecord(False)
            If r.Result <> IMethodResult.MethodResultStatus.OK Then
              'Return failure

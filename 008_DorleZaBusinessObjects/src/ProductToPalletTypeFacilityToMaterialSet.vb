@@ -648,10 +648,14 @@ Public Class ProductToPalletTypeFacilityToMaterialSet
                     For i = 0 To checkedValues.Length - 1
                         checkedId = checkedValues(i)
                         .ClearFilterParameters()
+                        .ProductToPalletTypeId() = Id
+                        .FacilityId() = checkedId
                         If Not RecordExists(filterArgs) Then
 
                             '' Add it
                             AddNew()
+                            ProductToPalletTypeId = Id
+                            FacilityId = checkedId
                             ' Events are not broadcast for each item.
                             Dim result As IMethodResult = SaveRecord(False)
                             If result.Result <> IMethodResult.MethodResultStatus.Success Then

@@ -660,9 +660,13 @@ Public Class ProductionPlanTemplateToGrader
                 Dim value As Integer = checkedValues(i)
                 'See if record exists
                 args.ClearFilterParameters()
+                args.ProductionPlanTemplateId("=") = deleteForeignKeyValue
+                args.GraderId("=") = value
                 'If record does not exist then add it
                 If RecordExists(args) = False Then
                     Me.AddNew()
+                    Me.ProductionPlanTemplateId = deleteForeignKeyValue
+                    Me.GraderId = value
                     Dim mr As IMethodResult = Me.SaveRecord(False)
                     If mr.Result <> IMethodResult.MethodResultStatus.OK Then
                         Return mr

@@ -458,8 +458,12 @@ Public Class ProductionPlanToGrader
                     For i = 0 To checkedValues.Length - 1
                         itemId = CType(checkedValues(i), Integer)
                         .ClearFilterParameters()
+                        .ProductionPlanId("=") = CInt(parentId)
+                        .GraderId("=") = itemId
                         If Not RecordExists(fa) Then
                             Me.AddNew()
+                            Me.ProductionPlanId = CInt(parentId)
+                            Me.GraderId = itemId
                             Dim methodResult As Torvovia.Interfaces.IMethodResult = Me.SaveRecord(False)
                             If methodResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
                                 Return methodResult

@@ -308,8 +308,12 @@ Public Class ProductionPlanToOrderLine
             For i = 0 To checkedValues.Length - 1
                 deletedId = CInt(checkedValues(i))
                 .ClearFilterParameters()
+                .ProductionPlanId() = searchId
+                .OrderLineId() = deletedId
                 If Not Me.RecordExists(filterArgs) Then
                     Me.AddNew()
+                    Me.ProductionPlanId = searchId
+                    Me.OrderLineId = deletedId
                     Dim result = SaveRecord(False)
                     If result.Result <> IMethodResult.MethodResultStatus.OK Then Return result
                 End If

@@ -639,11 +639,15 @@ Public Class SeedBatchToPicker
                         '## FIRSTLY to find out if this record has already been setup:
                         '
                         .ClearFilterParameters()
+                        .SeedBatchId = id
+                        .PickerId = objectId
                         If RecordExists(filterArgs) = False Then
                             '
                             '## INSERT THIS RECORD:
                             '
                             Me.AddNew()
+                            Me.SeedBatchId = id
+                            Me.PickerId = objectId
                             '
                             '## SAVE:
                             '

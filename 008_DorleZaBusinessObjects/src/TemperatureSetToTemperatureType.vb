@@ -540,12 +540,16 @@ Inherits BaseBusinessClass
             Dim iChildId = CInt(checkedValues(iChecked))
 
             .ClearFilterParameters()
+            .TemperatureSetId("=") = iParentId
+            .TemperatureTypeId("=") = iChildId
 
 
             'Now Look for Existing Record in table
             If Not RecordExists(filterArgs) Then
               'Insert
               AddNew()
+              TemperatureSetId = iParentId
+              TemperatureTypeId = iChildId
 
               ' Saved with events off. The first failed insert stops the loop and is returned, and
               ' earlier inserts are not undone by this method.

@@ -508,9 +508,13 @@ Public Class TemplateGraderSetupToGrader
             For i As Integer = 0 To checkedValues.Length - 1
                 DoWhenChecked = checkedValues(i)
                 .ClearFilterParameters()
+                .TemplateGraderSetupId("=") = lParentId
+                .GraderId("=") = DoWhenChecked
                 If Not RecordExists(fArgs) Then
                     'Row does not exist
                     AddNew()
+                    TemplateGraderSetupId = lParentId
+                    GraderId = DoWhenChecked
                     ' No per-row broadcast is sent while a checked list is being saved.
                     result = SaveRecord(False)
                     If result.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then

@@ -442,17 +442,23 @@ Imports System.Runtime.Serialization
                 With filArgs
                     For Each id As Integer In checkedValues
                         .ClearFilterParameters()
+                        .TemplatePackJobId = thingId
+                        .PrintingStationAreaId = id
                         'I cant see any code that would have CurrentValue be anything but an INTEGER
 
                         'Check for an existing row
                         If Me.RecordExists(filArgs) = False Then
                             Me.AddNew()
+                            Me.TemplatePackJobId = thingId
+                            Me.PrintingStationAreaId = id
                             imr = Me.SaveRecord(False)
                             If imr.Result <> IMethodResult.MethodResultStatus.Success Then Return imr
                         End If
                     Next
                     For Each id As Integer In unCheckedValues
                         .ClearFilterParameters()
+                        .TemplatePackJobId = thingId
+                        .PrintingStationAreaId = id
                         If Me.RecordExists(filArgs) Then
                             Me.EnforceDelete = True
                             imr = Me.DeleteRecordsByFilterArguments(filArgs, False, True)

@@ -78,4 +78,36 @@ Public Class DorleZaDatabaseTests
         Assert.True(New AdjustmentReason(_app.SysArgs).RecordExists(ids(1)))
     End Sub
 
+    <Fact>
+    Public Sub ALinkTablesCheckedListAddsTheTickedLinkAndDeletesTheUntickedOneAlone()
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, _installed.Value.Result)
+        _app.SysArgs.AppUserId = 1
+        For Each pair In {({10, 1}), ({10, 2}), ({11, 1})}
+            Dim saved As IMethodResult = New DowntimeReasonToLabourRole(_app.SysArgs) With {.DowntimeReasonId = pair(0), .LabourRoleId = pair(1)}.SaveRecord()
+            Assert.True(saved.Result = IMethodResult.MethodResultStatus.Success, saved.ErrorMessage & saved.ToValidationString())
+        Next
+        ' Downtime reason 10: role 3 ticked, role 1 unticked.
+        Dim result = New DowntimeReasonToLabourRole(_app.SysArgs).SaveCheckedListData(Nothing, "DowntimeReason", 10, New Object() {3}, New Object() {1}, Nothing)
+        Assert.True(result.Result = IMethodResult.MethodResultStatus.Success, result.ErrorMessage & result.ToValidationString())
+        Dim links = {({10, 1}), ({10, 2}), ({10, 3}), ({11, 1})}.Select(Function(pair)
+                                                                      Dim filter As New DowntimeReasonToLabourRole.FilterArguments
+                                                                      filter.DowntimeReasonId("=") = pair(0)
+                                                                      filter.LabourRoleId("=") = pair(1)
+                                                                      Return New DowntimeReasonToLabourRole(_app.SysArgs).RecordExists(filter)
+                                                                  End Function)
+        Assert.Equal({False, True, True, True}, links.ToArray())
+
+        ' Facility 2 unticks a template whose id is the key of facility 1's link: facility 1 keeps its link.
+        Dim costs As New FacilityCostsTemplate(_app.SysArgs)
+        result = costs.SaveCheckedListData(Nothing, "Facility", 1, New Object() {5}, New Object() {}, Nothing)
+        Assert.True(result.Result = IMethodResult.MethodResultStatus.Success, result.ErrorMessage & result.ToValidationString())
+        Dim facilityOnesLink As New FacilityCostsTemplate.FilterArguments
+        facilityOnesLink.FacilityId("=") = 1
+        facilityOnesLink.OperationalCostTemplateId("=") = 5
+        Assert.True(New FacilityCostsTemplate(_app.SysArgs).RecordExists(facilityOnesLink))
+        result = New FacilityCostsTemplate(_app.SysArgs).SaveCheckedListData(Nothing, "Facility", 2, New Object() {}, New Object() {CInt(costs.ID)}, Nothing)
+        Assert.True(result.Result = IMethodResult.MethodResultStatus.Success, result.ErrorMessage)
+        Assert.True(New FacilityCostsTemplate(_app.SysArgs).RecordExists(facilityOnesLink))
+    End Sub
+
 End Class

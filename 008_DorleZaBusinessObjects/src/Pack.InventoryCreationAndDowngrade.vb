@@ -45,12 +45,12 @@ Partial Public Class Pack
             ' These checks return False before any pack row is written.
             If packjob.Packrun.Facility.PackerId <= 0 Then
                 errMsg = $"Cannot create packs: Packer not set for facility {packjob.Packrun.Facility.FacilityDescription}"
-                Return False
+                Throw New Exception(errMsg)
             End If
 
             If packjob.Product.NoPackingAllowed Then
                 errMsg = $"Cannot create packs: Packing not allowed for product {packjob.Product.ProductCode}"
-                Return False
+                Throw New Exception(errMsg)
             End If
 
             Dim transmanager As New TransactionManager(mSysArgs, trans)

@@ -39,7 +39,7 @@ Partial Public Class ReportDataFactory
       ' Quantity and TotalWeight are summed over the group, so rows of 40 and 60 give 100.
       newRow("Quantity") = grouping.Sum(Function(row) row.NzInt("Quantity"))
       newRow("TotalWeight") = grouping.Sum(Function(row) row.NzDec("TotalWeight"))
-      newRow("TotalPallets") = grouping.Count(Function(row) row.NzStr("PalletNumber"))
+      newRow("TotalPallets") = grouping.Count()
       dt.Rows.Add(newRow)
     Next
 

@@ -894,7 +894,7 @@ Public Class AccountingBranch
                         ' as deleted, so Successful is returned without touching the database,
                         ' unless EnforceDelete asks for the delete to go ahead. The test reads
                         ' DeletedDate from whatever OpenRecord loaded.
-                        If Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                        If methResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                         Else
                             If methResult.Result <> IMethodResult.MethodResultStatus.Successful Then

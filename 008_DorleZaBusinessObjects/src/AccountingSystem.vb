@@ -629,9 +629,9 @@ Public Class AccountingSystem
                     Dim result As IMethodResult = OpenRecord(value)
                     ' The record counts as already deleted when its DeletedDate is before the
                     ' server's current time, and EnforceDelete bypasses that. This test runs
-                    ' before the open result is checked. And, not AndAlso, means GetServerDate
-                    ' is always called.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    ' only after the open succeeded. And, not AndAlso, means GetServerDate
+                    ' is then always called.
+                    If result.Result = IMethodResult.MethodResultStatus.ENM_Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.ENM_Success) 'Already Deleted
                     End If
                     If result.Result <> IMethodResult.MethodResultStatus.ENM_Success Then

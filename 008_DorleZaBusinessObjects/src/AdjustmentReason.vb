@@ -687,7 +687,7 @@ Imports System.ComponentModel.DataAnnotations
             deleteResult = OpenRecord(value)
             ' The stored DeletedDate is compared with the server's date, so the outcome does
             ' not depend on the client clock. Both sides of the And are evaluated, so the
-            ' server date is always fetched. This test runs before the open result is checked.
+            ' server date is always fetched. This test runs after the open result is checked.
             If deleteResult.Result <> IMethodResult.MethodResultStatus.Complete Then
                 Return deleteResult
             ElseIf DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then

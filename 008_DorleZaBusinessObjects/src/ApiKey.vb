@@ -611,7 +611,7 @@ Public Class ApiKey
         Try
             Dim methResult As Torvovia.Interfaces.IMethodResult = OpenRecord(value)
 
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+            If methResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                 Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
             End If
 

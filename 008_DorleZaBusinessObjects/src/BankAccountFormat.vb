@@ -939,7 +939,7 @@ Public Class BankAccountFormat
 					errmsg = OpenRecord(value)
 
 					REM ' Test if already deleted
-					If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+					If errmsg.Result = IMethodResult.MethodResultStatus.Complete AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
 						Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
 					End If
 

@@ -569,7 +569,7 @@ Public Overrides Function DeleteRecord(value As Object, broadCastEvents As Boole
                 ' The server date is used instead of the local clock so that all clients agree
                 ' on whether a record is already deleted. EnforceDelete forces the delete to
                 ' go ahead regardless.
-                If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (EnforceDelete = False) Then
+                If methodResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (EnforceDelete = False) Then
                     'Record has already been deleted so return success
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 End If

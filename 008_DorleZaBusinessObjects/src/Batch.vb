@@ -1001,7 +1001,7 @@ Public Class Batch
                         mr = OpenRecord(value)
 
                         '+++ used to be OK but we dont allow reactivation via deletion now.
-                        If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And
+                        If mr.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And
                                      EnforceDelete = False Then
                             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                         End If

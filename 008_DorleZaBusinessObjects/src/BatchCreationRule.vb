@@ -829,7 +829,7 @@ Public Class BatchCreationRule
                     datMethodResult = OpenRecord(value)
 
                     'Already Deleted?
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If datMethodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

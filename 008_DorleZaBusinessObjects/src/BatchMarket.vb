@@ -1037,7 +1037,7 @@ Public Class BatchMarket
                     ' When the stored DeletedDate is earlier than the server date and
                     ' EnforceDelete is off, the record counts as already deleted. Successful is
                     ' returned without running the delete or the audit.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)    ' Already Deleted
+                    If mr.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)    ' Already Deleted
                     If mr.Result <> IMethodResult.MethodResultStatus.Successful Then Return mr
 
                     ' The checks run in a fixed order: delete permission, then child records, then

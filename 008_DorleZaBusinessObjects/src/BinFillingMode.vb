@@ -833,7 +833,7 @@ Public Property BinFillingModeDescription() As String
                     ' A record whose DeletedDate is earlier than the server's date is returned as
                     ' Success with no delete command run, unless EnforceDelete is set. The
                     ' comparison uses the database server's clock, not the local one.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+                    If objmethodresult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

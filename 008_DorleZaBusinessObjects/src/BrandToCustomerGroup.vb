@@ -708,7 +708,7 @@ Public Class BrandToCustomerGroup
             ' A record whose DeletedDate is before the server date counts as already deleted.
             ' Unless EnforceDelete is set, the call returns success without running the delete
             ' command.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+            If resMeth.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             If resMeth.Result <> IMethodResult.MethodResultStatus.Success Then Return resMeth
 
             ' Passes ignoreWarnings as True, so delete warnings never stop this path; only

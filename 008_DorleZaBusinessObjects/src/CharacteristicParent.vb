@@ -812,8 +812,8 @@ Imports Torvovia.Interfaces
 
                     ' A record whose DeletedDate is already before the server date counts as
                     ' deleted, and returns Pass with no further work unless EnforceDelete is set.
-                    ' This test runs before OpenRecord's result is checked.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    ' This test runs only after OpenRecord succeeded.
+                    If myMethodResult.Result = IMethodResult.MethodResultStatus.Pass AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
                     Else
 

@@ -708,7 +708,7 @@ Public Class CharacteristicType
             mResult = OpenRecord(value)
 
             ' Check that this object is not attempting to delete a previously deleted record when DeletedDate has been defined
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+            If mResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                 ' A DeletedDate earlier than the server date means the record is already deleted.
                 ' Success is returned with no write, audit or broadcast unless EnforceDelete is
                 ' set.

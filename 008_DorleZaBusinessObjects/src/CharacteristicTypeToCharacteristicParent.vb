@@ -618,7 +618,7 @@ Imports System.ComponentModel.DataAnnotations
                     ' A record whose DeletedDate is earlier than the server date counts as
                     ' already deleted and returns Success without touching the database,
                     ' unless EnforceDelete is set.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)   'Already deleted!
+                    If returnValue.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)   'Already deleted!
                     If returnValue.Result <> IMethodResult.MethodResultStatus.Success Then Return returnValue
                     returnValue = DeleteRecordOK(value, True)
                     If returnValue.Result <> IMethodResult.MethodResultStatus.Success Then Return returnValue

@@ -941,7 +941,7 @@ Partial Public Class ChargeBasis
             ' i.	Open the record:
             Dim invoiceMethodRes As IMethodResult = OpenRecord(value)
 
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+            If invoiceMethodRes.Result = IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.OK)
             End If
 

@@ -998,7 +998,7 @@ Public Class ChargeMethod
                         ' as deleted, so the call reports success without running the delete
                         ' again. EnforceDelete overrides this. The server's clock is used, not
                         ' the client's.
-                        If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                        If oResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                         End If
 

@@ -729,7 +729,7 @@ Public Class ContainerType
                     ' A DeletedDate earlier than the server's date counts as already deleted.
                     ' Unless EnforceDelete is set, the call then returns success without
                     ' deleting anything.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If deleteResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
 

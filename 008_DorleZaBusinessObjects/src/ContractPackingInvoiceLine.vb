@@ -839,7 +839,7 @@ Public Class ContractPackingInvoiceLine : Inherits BaseBusinessClass
             ' A line whose DeletedDate is earlier than the server date is treated as already
             ' deleted, and success is returned without deleting it again. EnforceDelete turns this
             ' shortcut off.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+            If myMethodResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If
 

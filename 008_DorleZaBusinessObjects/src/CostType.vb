@@ -1097,7 +1097,7 @@ Public Class CostType
                     ' A record whose DeletedDate is already earlier than the server date is
                     ' reported as a success and left as it is. Only EnforceDelete lets such a
                     ' record go on to the delete command.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If DeleteRecord.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
                         'Calling Code can catch this condition rather than re-calling with enforce delete to get this far.
                     End If

@@ -762,7 +762,7 @@ Public Class CountryOfOrigin : Inherits BaseBusinessClass
                     ' When DeletedDate is before the server date, the record counts as already
                     ' deleted. Deleting it again returns Success and does nothing more, unless
                     ' EnforceDelete is set.
-                    If ((Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction))) And (Me.EnforceDelete = False) Then
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso ((Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction))) And (Me.EnforceDelete = False) Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result

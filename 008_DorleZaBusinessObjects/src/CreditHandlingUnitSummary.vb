@@ -734,8 +734,8 @@ Public Class CreditHandlingUnitSummary
           Dim myResult As IMethodResult = OpenRecord(value)
           ' A record whose DeletedDate is already earlier than the server date counts as deleted
           ' and is reported as a success with no further work, unless EnforceDelete is set. This
-          ' test comes before the open result is examined.
-          If Me.DeletedDate < MyBase.mSysArgs.GetServerDate(Me.mDbTransaction) And Me.EnforceDelete = False Then
+          ' test runs only after the open succeeded.
+          If myResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < MyBase.mSysArgs.GetServerDate(Me.mDbTransaction) And Me.EnforceDelete = False Then
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
           End If
           If myResult.Result <> IMethodResult.MethodResultStatus.Successful Then Return myResult

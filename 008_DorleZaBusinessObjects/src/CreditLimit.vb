@@ -829,7 +829,7 @@ Partial Public Class CreditLimit
           mr = OpenRecord(value)
           ' A record whose DeletedDate is earlier than the server date is treated as already
           ' deleted and reported as success. EnforceDelete overrides this and deletes it again.
-          If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+          If mr.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
           End If
           If mr.Result <> IMethodResult.MethodResultStatus.Successful Then

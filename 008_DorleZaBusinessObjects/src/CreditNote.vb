@@ -1095,7 +1095,7 @@ Partial Public Class CreditNote
 					' A note whose DeletedDate is earlier than the server date is treated as
 					' already deleted, and success returns with nothing done, unless
 					' EnforceDelete is set.
-					If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+					If nReturnValue.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
 						Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 					End If
 					If Not nReturnValue.Result = IMethodResult.MethodResultStatus.Successful Then Return nReturnValue

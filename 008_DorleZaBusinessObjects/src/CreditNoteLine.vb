@@ -739,7 +739,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                     ' A DeletedDate earlier than the server's current date counts as already
                     ' deleted. Without EnforceDelete that returns success and skips the
                     ' children, audit, broadcast and cost queue.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+                    If methodResult.Result = IMethodResult.MethodResultStatus.success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                         'Record already deleted & EnforceDelete still false, simply return success
                         Return New MethodResult(IMethodResult.MethodResultStatus.success)
                     End If

@@ -816,7 +816,7 @@ Public Class CreditPack
                     ' that marker is not earlier than the server date. A row with an earlier
                     ' DeletedDate counts as already deleted and returns Successful without another
                     ' delete, unless EnforceDelete is set.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If objectResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
 

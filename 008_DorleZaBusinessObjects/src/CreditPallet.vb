@@ -1095,13 +1095,12 @@ Implements DorleZa.Interfaces.IBulkTransactionClass
                     ' the method returns success without changes unless EnforceDelete is set.
                     returnMethodResult = Me.OpenRecord(value)
                     ' if record is old only delete if enforcing deelte
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+                    If returnMethodResult.Result = IMethodResult.MethodResultStatus.SUCCESS AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                         ' Old record - 'deleted' already  so just return
                         Return New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
                     End If
 
 
-                    ' A failed open is returned only after the deleted-date check.
                     If Not returnMethodResult.Result = IMethodResult.MethodResultStatus.SUCCESS Then
                         Return returnMethodResult
                     End If

@@ -762,7 +762,7 @@ Public Overrides Function DeleteRecord(value As Object, broadCastEvents As Boole
 		mResult = OpenRecord(value)
 
 		'If this record already has a deleted date then it cant be deleted.
-		If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+		If mResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 		' The DeletedDate test above runs against the row just opened. A date earlier than the
 		' server's current date counts as already deleted. It returns Success without any
 		' change unless EnforceDelete is set.

@@ -806,7 +806,7 @@ Partial Public Class CreditType
                     ' Make sure this record hasn't already been deleted, as this will cause problems
                     ' for recursive deletes etc.  Return something more intuitive than "record
                     ' locked on different page" message.
-                    If Me.DeletedDate() < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return _
+                    If oRet.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate() < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return _
                         New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                     If oRet.Result <> IMethodResult.MethodResultStatus.Success Then Return oRet

@@ -1122,7 +1122,7 @@ Public Class Currency
                     ' A record whose DeletedDate is already before the server date counts as
                     ' deleted. It returns Success with no checks, audit or broadcast unless
                     ' EnforceDelete is set.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If result.Result = MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(MethodResultStatus.Success)
                     End If
 

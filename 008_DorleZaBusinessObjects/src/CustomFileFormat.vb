@@ -1220,7 +1220,7 @@ Public Class CustomFileFormat
                     ' DeletedDate is already earlier than the server date. A live record holds
                     ' EmptyDateValue, so live records only get past this test when that value
                     ' sorts after the server date. EnforceDelete bypasses the test.
-                    If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False) Then
+                    If myResult.Result = IMethodResult.MethodResultStatus.Success AndAlso (DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False) Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

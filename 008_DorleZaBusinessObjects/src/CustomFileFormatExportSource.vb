@@ -723,7 +723,7 @@ Public Class CustomFileFormatExportSource
 			' A record whose DeletedDate is already earlier than the server date counts as
 			' deleted, and success is returned without further work unless EnforceDelete is
 			' set.
-			If (DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction)) And Not EnforceDelete Then
+			If rslt.Result = IMethodResult.MethodResultStatus.cvSuccess AndAlso (DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction)) And Not EnforceDelete Then
 				Return New MethodResult(IMethodResult.MethodResultStatus.cvSuccess)
 			End If
 

@@ -583,7 +583,7 @@ Public Class CustomFileFormatFileType
             ' A DeletedDate before the server's current date is taken to mean the record is
             ' already deleted. Unless EnforceDelete is set, this returns Success and does no
             ' further work.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (Not EnforceDelete) Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+            If lMethodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (Not EnforceDelete) Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             If lMethodResult.Result <> IMethodResult.MethodResultStatus.Success Then Return lMethodResult
 
             ' Warnings are ignored here, so only errors from DeleteRecordOK, such as the type

@@ -1373,7 +1373,7 @@ Public Class [CustomFileFormatMapping]
 			' Open the existing record so that it can be validated before the delete is allowed.
 			methodResult = Me.OpenRecord(value)
 
-			If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+			If methodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
 				Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 			End If
 

@@ -1110,7 +1110,7 @@ Public Class CustomFileFormatMappingExportField
             result = OpenRecord(value)
             ' Unless EnforceDelete is set, a DeletedDate earlier than the server's current
             ' date returns Success without deleting again.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If result.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 ' Already Deleted
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If

@@ -554,7 +554,7 @@ Public Class CustomFileFormatMappingFormatType
             Dim result As Torvovia.Interfaces.IMethodResult = OpenRecord(value)
 
             'Check Record can be deleted
-            If Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
+            If result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK AndAlso Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
                 ' When the opened DeletedDate is earlier than the server date and EnforceDelete is
                 ' off, this returns OK without running the delete, the audit or the broadcast.
                 Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK)

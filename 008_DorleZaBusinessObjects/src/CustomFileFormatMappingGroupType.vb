@@ -604,8 +604,8 @@ Public Class CustomFileFormatMappingGroupType
                     result = OpenRecord(value)
                     ' The comparison uses the server date, not the local clock. When
                     ' DeletedDate is earlier and EnforceDelete is off, Success is returned at
-                    ' once, before the result of OpenRecord is examined.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    ' once, provided OpenRecord succeeded.
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         'record already deleted
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     Else

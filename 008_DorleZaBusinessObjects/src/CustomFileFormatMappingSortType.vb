@@ -626,7 +626,7 @@ Public Class CustomFileFormatMappingSortType : Inherits BaseBusinessClass
 
                     Dim mr = OpenRecord(value)
 
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+                    If mr.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

@@ -523,7 +523,7 @@ Public Class CustomFileFormatSecondaryExportSource
             ' A record whose DeletedDate is already earlier than the server date counts as
             ' already deleted. It returns Success without touching the database unless
             ' EnforceDelete is set.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (Not EnforceDelete) Then
+            If result.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (Not EnforceDelete) Then
 
               result = New MethodResult(IMethodResult.MethodResultStatus.Success)
             Else

@@ -792,10 +792,10 @@ Public Class CustomFileFormatType
                     ' being deleted.
                     myResult = OpenRecord(value)
 
-                    ' This check runs before the OpenRecord result is tested. A DeletedDate
+                    ' This check runs only after OpenRecord succeeded. A DeletedDate
                     ' earlier than the server's current date returns Success without touching the
                     ' row, unless EnforceDelete is set.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+                    If myResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                     If myResult.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return myResult

@@ -852,7 +852,7 @@ Public Class CustomPalletCardReportFormat
             ' A row whose DeletedDate is already before the server date is treated as deleted, and
             ' Success is returned without running the delete again. EnforceDelete turns this
             ' shortcut off.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If myMethodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
             End If
             If Not myMethodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then

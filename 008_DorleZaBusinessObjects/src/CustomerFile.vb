@@ -837,7 +837,7 @@ Public Class CustomerFile
         Try
             objMethodResult = OpenRecord(value)
             ' No need to do any other checks if it is already deleted.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) _
+            If objMethodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) _
                 And Not Me.EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If

@@ -1293,8 +1293,8 @@ Public Class CustomerGroup
             ' A record whose deleted date already lies before the server's current date counts
             ' as deleted. The call reports success without checking dependents or writing
             ' again. EnforceDelete skips this shortcut. The test reads DeletedDate as left by
-            ' the OpenRecord call just above, before that call's result is checked.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            ' the OpenRecord call just above, and runs only when that call succeeded.
+            If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 ' then referential integrity at a previous time
                 Return (New MethodResult(IMethodResult.MethodResultStatus.Success))
             End If

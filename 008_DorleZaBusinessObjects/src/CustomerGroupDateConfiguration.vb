@@ -664,7 +664,7 @@ Public Class CustomerGroupDateConfiguration
                ' deleted, and the call returns success without touching the database. Set
                ' EnforceDelete to delete it anyway. The comparison uses the server clock, not the
                ' local one.
-               If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+               If returnPack.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                If returnPack.Result <> IMethodResult.MethodResultStatus.Success Then Return returnPack
                ' Warnings are always ignored at this point, whatever ignoreWarnings the caller
                ' passed.

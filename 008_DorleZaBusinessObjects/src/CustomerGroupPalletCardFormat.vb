@@ -886,7 +886,7 @@ Public Class CustomerGroupPalletCardFormat
                     ' A DeletedDate earlier than the server date counts as already deleted and
                     ' returns Success without a physical delete, unless EnforceDelete is set.
                     ' NewCommon sets EnforceDelete to True.
-                    If DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then
+                    If mr.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then
                         Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
                     End If
 

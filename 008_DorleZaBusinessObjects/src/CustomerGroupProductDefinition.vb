@@ -902,7 +902,7 @@ Public Class CustomerGroupProductDefinition
           '## a) Check there are no BLOCKING records before we start the DeleteRecord
           sqlMsg = Me.OpenRecord(value)
           '## Is the record already Soft-Deleted?
-          If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+          If sqlMsg.Result = MethodResultStatus.OK AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
             ' A DeletedDate earlier than the server date counts as already soft-deleted. Unless
             ' EnforceDelete is set, the call returns OK without changing anything or
             ' broadcasting.

@@ -1284,7 +1284,7 @@ Public Class CustomerMobileProductAttribute
 
           ' When DeletedDate is already earlier than the server date and EnforceDelete is False,
           ' this returns OK without running the delete command, audit or broadcast.
-          If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+          If result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
             Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK)
           End If
           If result.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK Then

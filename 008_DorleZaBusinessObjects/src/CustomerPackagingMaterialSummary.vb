@@ -880,7 +880,7 @@ Public Class CustomerPackagingMaterialSummary
                     ' A record whose DeletedDate is earlier than the server date counts as already
                     ' deleted. The call then reports Success without running the delete, unless
                     ' EnforceDelete is set. The server clock is used here, not the local one.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not (Me.EnforceDelete) Then
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not (Me.EnforceDelete) Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     If result.Result <> IMethodResult.MethodResultStatus.Success Then

@@ -832,7 +832,7 @@ Public Class CustomerPlan
                     Dim result As IMethodResult = Me.OpenRecord(value) ' Re-open record in case any changes have occurred.
                     ' If the stored DeletedDate is earlier than the server date and EnforceDelete
                     ' is off, this returns Success without running the delete.
-                    If Not Me.DeletedDate >= mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso Not Me.DeletedDate >= mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     If Not result.Result = IMethodResult.MethodResultStatus.Success Then Return result
                     ' Passing True here means plan-line warnings from DeleteRecordOK never block
                     ' this delete; only errors do.

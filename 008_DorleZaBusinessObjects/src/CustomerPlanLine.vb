@@ -1341,7 +1341,7 @@ Public Class CustomerPlanLine
                     ' is returned without touching it again. EnforceDelete bypasses this so
                     ' the row can be removed anyway. A live row passes this check only if
                     ' Constants.EmptyDateValue compares not earlier than the server date.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And
+                    If rslt.Result = IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And
                        Not EnforceDelete Then
                         'Already deleted in the past
                         Return New MethodResult(IMethodResult.MethodResultStatus.OK)

@@ -605,7 +605,7 @@ Public Class CustomerPlanType
             ' A record counts as already deleted when its DeletedDate is before the server
             ' date, so a live record's EmptyDateValue must not fall before the server date.
             ' EnforceDelete skips this shortcut and deletes again.
-            If (DeletedDate) < (mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
+            If mr.Result = IMethodResult.MethodResultStatus.Success AndAlso (DeletedDate) < (mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
                 'Deleting an already deleted item is ok
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 

@@ -641,9 +641,9 @@ Public Class CustomerPricingPeriod
             Dim result As IMethodResult
             result = Me.OpenRecord(value)
             ' Unless EnforceDelete is set, a record whose DeletedDate is earlier than the server
-            ' date ends the call with OK and nothing changed. This test runs before the OpenRecord
-            ' result is examined.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.OK)
+            ' date ends the call with OK and nothing changed. This test runs only after the OpenRecord
+            ' call succeeded.
+            If result.Result = IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.OK)
 
             If result.Result <> IMethodResult.MethodResultStatus.OK Then Return result
             ' The firewall check runs with warnings ignored, so only blocking errors stop the

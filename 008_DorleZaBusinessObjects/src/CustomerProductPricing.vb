@@ -773,7 +773,7 @@ Public Class CustomerProductPricing
             ' A record whose DeletedDate is earlier than the server's date counts as already
             ' deleted and returns success unless EnforceDelete is set. The server date is read
             ' inside mDbTransaction, so the client clock plays no part.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful) ' Already deleted
+            If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful) ' Already deleted
 
             If result.Result <> IMethodResult.MethodResultStatus.Successful Then Return result
 

@@ -815,7 +815,7 @@ Public Class CustomerToSubCustomer
         Try
             result = OpenRecord(value)
             'If record has been previously deleted, just exit the call.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If
             If result.Result <> IMethodResult.MethodResultStatus.Successful Then Return result

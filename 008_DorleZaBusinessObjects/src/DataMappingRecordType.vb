@@ -492,7 +492,7 @@ Public Class DataMappingRecordType : Inherits BaseBusinessClass
                wsResult = OpenRecord(value)
                ' A deleted date earlier than the server date is taken as an earlier soft delete
                ' and reported as success, unless EnforceDelete is set.
-               If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+               If wsResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                   '() return success as the original delete did happen.
                   Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                ElseIf wsResult.Result <> IMethodResult.MethodResultStatus.Success Then

@@ -660,7 +660,7 @@ Public Class DateType
                     Dim filterArgs As FilterArguments
                     ' (to get the details from the database use OpenRecord(value) to load up the record)
                     methodResult = OpenRecord(value)
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If methodResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
                     If methodResult.Result <> IMethodResult.MethodResultStatus.Successful Then

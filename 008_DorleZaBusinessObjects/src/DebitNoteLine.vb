@@ -779,8 +779,8 @@ Public Class DebitNoteLine
             Dim result As IMethodResult = OpenRecord(value)
             ' A line whose DeletedDate is already before the server date is treated as deleted. It
             ' returns success with no further work unless EnforceDelete is set. This test runs
-            ' before the OpenRecord result is checked.
-            If Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then
+            ' only after OpenRecord succeeded.
+            If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If
             If result.Result <> IMethodResult.MethodResultStatus.Successful Then Return result

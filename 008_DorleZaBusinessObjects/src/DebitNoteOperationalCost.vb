@@ -1084,8 +1084,8 @@ Public Class DebitNoteOperationalCost
                     ' A record whose DeletedDate is earlier than the server date counts as already
                     ' deleted. Unless EnforceDelete is set, it returns Success without another
                     ' delete. And, not AndAlso, is used, so GetServerDate is called on every local
-                    ' delete.
-                    If DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then
+                    ' delete whose open succeeded.
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result

@@ -775,7 +775,7 @@ Public Overrides Function SaveCheckedListData(ByVal datObject As IDataObject, By
           Dim methodResult As IMethodResult = OpenRecord(value)
           ' A record whose DeletedDate is already earlier than the server's current date counts as
           ' deleted. Success is returned without another write unless EnforceDelete is set.
-          If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+          If methodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
           End If
 

@@ -697,7 +697,7 @@ Public Class DebitType
                     ' A record whose DeletedDate is earlier than the server date returns success
                     ' here with no delete, unless EnforceDelete is set. The comparison uses the
                     ' server's date, not the local clock.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(MethodResultStatus.Successful)
+                    If myResult.Result = MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(MethodResultStatus.Successful)
                     If myResult.Result <> MethodResultStatus.Successful Then Return myResult
 
                     'Check if delete is OK

@@ -831,7 +831,7 @@ Public Class DeductionType
                     ' A DeletedDate earlier than the server date counts as already deleted. Unless
                     ' EnforceDelete is set, the call returns Success without doing anything, so
                     ' deleting the same record twice is harmless.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     With result

@@ -786,10 +786,10 @@ Public Class DefaultTransportCost
                     ' Opening loads the record into this instance, so the DeletedDate tested below
                     ' is the stored value.
                     Dim methResult As Torvovia.Interfaces.IMethodResult = OpenRecord(value)
-                    ' This check runs before the open result is looked at. A record whose
+                    ' This check runs only after the open succeeded. A record whose
                     ' DeletedDate is earlier than the server date returns OK with nothing deleted,
                     ' unless EnforceDelete is set.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.OK)
+                    If methResult.Result = IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.OK)
                     If methResult.Result <> IMethodResult.MethodResultStatus.OK Then
                         Return methResult
                     End If

@@ -694,7 +694,7 @@ Public Class DeletedPack
                 Try
                     Dim result As IMethodResult = OpenRecord(value)
                     ' The comparison is against the database server's clock, not the local one.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Ok) 'Note: this STOPS normal users deleting items that have previously been deleted, and SysManagers who MUST use enforceDelete = true.
+                    If result.Result = IMethodResult.MethodResultStatus.Ok AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Ok) 'Note: this STOPS normal users deleting items that have previously been deleted, and SysManagers who MUST use enforceDelete = true.
                     If result.Result <> IMethodResult.MethodResultStatus.Ok Then Return result
                     ' Warnings are always ignored at this step, whatever the caller's
                     ' ignoreWarnings holds; only an error stops the delete.

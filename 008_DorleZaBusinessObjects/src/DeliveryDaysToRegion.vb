@@ -817,7 +817,7 @@ Public Property DeletedDate() As Date
             Dim ret As IMethodResult = OpenRecord(value)
 
             'If the record's deleted date has already passed it is already soft deleted, so do not try to delete it again
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+            If ret.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                 Return (New MethodResult(IMethodResult.MethodResultStatus.Successful))
             End If
             If ret.Result <> IMethodResult.MethodResultStatus.Successful Then

@@ -882,7 +882,7 @@ Public Class DespatchAllocatePack
 
      ' A DeletedDate before the server's current date counts as already deleted. The call then
      ' returns success without touching the row, unless EnforceDelete is set.
-     If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+     If opResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
       'Record is already deleted therefore nothing to do.
       Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
      End If

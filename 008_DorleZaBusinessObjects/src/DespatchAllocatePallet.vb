@@ -691,7 +691,7 @@ Required(ErrorMessage:="Pallet is required"), _
                     ' as deleted. Deleting it again returns OK without touching the database
                     ' unless EnforceDelete is set. This test uses the server clock, not the
                     ' client's.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+                    If mymethodResult.Result = IMethodResult.MethodResultStatus.OK AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.OK)
                     End If
                     ' DeleteRecordOK, then DeleteChildren, then the delete command. Each step

@@ -1026,7 +1026,7 @@ Public Class DespatchAllocatePartPallet
                     oMethodResult = Me.OpenRecord(value)
 
                     'Check whether record has been previously deleted
-                    If DeletedDate() < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete() = False Then
+                    If oMethodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate() < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete() = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

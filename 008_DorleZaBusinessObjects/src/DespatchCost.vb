@@ -645,7 +645,7 @@ Imports System.Data.Common
             ' A row whose DeletedDate is already earlier than the server date counts as deleted.
             ' Deleting it again returns Successful without running the delete command, unless
             ' EnforceDelete is set. The reference is the server date, not the local clock.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If DeleteRecord.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If
 

@@ -1005,7 +1005,7 @@ Imports System.ComponentModel
                         '
                         oRet = OpenRecord(value)
                         '
-                        If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                        If oRet.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                         End If
                         '

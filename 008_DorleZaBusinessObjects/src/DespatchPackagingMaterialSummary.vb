@@ -678,9 +678,9 @@ Public Class DespatchPackagingMaterialSummary
                     Try
                         resDelete = OpenRecord(value)
                         ' A record whose DeletedDate is earlier than the server date is treated as
-                        ' already deleted. It returns Success before the open result is looked at,
+                        ' already deleted. It returns Success after a successful open,
                         ' unless EnforceDelete is set.
-                        If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                        If resDelete.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                             Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
                         End If
                         If resDelete.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then

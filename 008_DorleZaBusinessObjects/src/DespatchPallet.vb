@@ -565,7 +565,7 @@ Public Class DespatchPallet
                 Dim mResult As Torvovia.Interfaces.IMethodResult
                 Try
                     mResult = OpenRecord(value)
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If mResult.Result = IMethodResult.MethodResultStatus.Result AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Result)
                     End If
                     If mResult.Result <> IMethodResult.MethodResultStatus.Result Then

@@ -1005,7 +1005,7 @@ Public Class DespatchPalletSummary
                     result = OpenRecord(value)
 
                     ' Check that the Parent does not have a DeleteDate set. That means it should be hidden from the user
-                    If (Me.DeletedDate) < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If result.Result = IMethodResult.MethodResultStatus.OK AndAlso (Me.DeletedDate) < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         ' Hidden so cant be deleted
                         Return New MethodResult(IMethodResult.MethodResultStatus.OK)
                     End If

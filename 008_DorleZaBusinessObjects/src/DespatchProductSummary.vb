@@ -1023,7 +1023,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                     ' A record counts as already deleted when its DeletedDate is before the
                     ' server's current date. In that case this returns OK without touching
                     ' children or auditing. Only EnforceDelete goes past this.
-                    If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (Not EnforceDelete) Then
+                    If mr.Result = IMethodResult.MethodResultStatus.OK AndAlso (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (Not EnforceDelete) Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.OK) 'Record already deleted
                     End If
                     If mr.Result <> IMethodResult.MethodResultStatus.OK Then Return mr

@@ -793,7 +793,7 @@ Public Overrides Overloads Function DeleteRecord(value As Object, broadCastEvent
     ' A record whose DeletedDate is already before the server's current date counts as
     ' deleted. Unless EnforceDelete is set, the call returns success with nothing further
     ' done. The server's date is used, not the local clock.
-    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+    If MethRes.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
       Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
     End If
 

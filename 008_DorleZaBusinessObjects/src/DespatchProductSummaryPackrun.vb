@@ -867,7 +867,7 @@ Imports System.Linq.Expressions
             ' A DeletedDate earlier than the server's current date counts as already deleted,
             ' and the method returns success without running the delete. EnforceDelete
             ' bypasses this check.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+            If mthR.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                 'Already Deleted
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If

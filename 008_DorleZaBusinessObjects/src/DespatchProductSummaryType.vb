@@ -659,7 +659,7 @@ Public Class DespatchProductSummaryType
                     ' without deleting again, running child deletes or writing another audit line.
                     ' The server clock is used, so the client machine's clock does not affect this
                     ' test.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+                    If mr.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                         'Record has already been logically deleted lets not go deleting it again
                         Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK)
                     End If

@@ -1134,7 +1134,7 @@ Public Class DespatchSundryCost
                     ' Unless EnforceDelete is set, a record whose DeletedDate is earlier than the
                     ' server date counts as already deleted, and Success is returned without
                     ' writing anything.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If iDeleteResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

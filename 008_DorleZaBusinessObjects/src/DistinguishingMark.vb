@@ -696,7 +696,7 @@ Public Class DistinguishingMark
                     ' Uses the server's date, not the client clock. A DeletedDate earlier than it
                     ' counts as already deleted, and Succeeded is returned with no further work
                     ' unless EnforceDelete is set.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+                    If methodResult.Result = IMethodResult.MethodResultStatus.Succeeded AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Succeeded)
                     End If
 

@@ -717,7 +717,7 @@ Public Class DocType
                     ' returns success without further work, unless EnforceDelete is set.
                     result = OpenRecord(value)
                     'Check if Record Already deleted.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then 'Exclude already deleted records.
+                    If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then 'Exclude already deleted records.
                         'Alread deleted. Do not process so exit sub.
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If

@@ -783,7 +783,7 @@ Public Class DowntimeReason
                     ' A record whose deleted date is already earlier than the server's current
                     ' time is reported as deleted successfully with no further work, unless
                     ' EnforceDelete is set.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If objOpenResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
                     If objOpenResult.Result <> IMethodResult.MethodResultStatus.Successful Then

@@ -671,7 +671,7 @@ Public Class DowntimeReasonToLabourRole
             ' A DeletedDate earlier than the database server's current date counts as already
             ' deleted. Success is then returned with no further work unless EnforceDelete is set.
             ' Server time is used, not the local clock.
-            If Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
+            If rslt.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
                 Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
             

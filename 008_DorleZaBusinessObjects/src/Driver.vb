@@ -804,7 +804,7 @@ Public Class Driver
                     '   => may cause the audit table to get more than one delete record
                     '      - which we don't want           
                     mthdResult = OpenRecord(value)
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If mthdResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
                     If mthdResult.Result <> IMethodResult.MethodResultStatus.Successful Then

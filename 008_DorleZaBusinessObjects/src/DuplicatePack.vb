@@ -970,7 +970,7 @@ RadListFilter(True, 0)>
                     'ensure record is ready for deleting
                     remoteResult = OpenRecord(value)
                     'exit if we could not locate record for deleting
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+                    If remoteResult.Result = IMethodResult.MethodResultStatus.OK AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.OK)
                     End If
                     If remoteResult.Result <> IMethodResult.MethodResultStatus.OK Then Return remoteResult

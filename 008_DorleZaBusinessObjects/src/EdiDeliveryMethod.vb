@@ -956,7 +956,7 @@ Public Class EdiDeliveryMethod
 
 			' A DeletedDate earlier than the server's current date is taken as already deleted.
 			' Success is reported without another delete unless EnforceDelete is set.
-			If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (Not EnforceDelete) Then
+			If result.Result = MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (Not EnforceDelete) Then
 				Return New MethodResult(MethodResultStatus.Success)	'Record has already been deleted - return success
 			End If
 

@@ -829,7 +829,7 @@ Public Class EdiExportFormat
 					Dim myMethodResult As IMethodResult
 					myMethodResult = OpenRecord(value)
 
-					If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
+					If myMethodResult.Result = IMethodResult.MethodResultStatus.Pass AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
 
 					If myMethodResult.Result <> IMethodResult.MethodResultStatus.Pass Then Return myMethodResult
 					' Warnings are passed as ignored here, so in standalone mode

@@ -668,10 +668,9 @@ Public Class EdiReportingUnit
             Dim deleteMethodResult As IMethodResult = OpenRecord(value)
             ' A record whose DeletedDate is already before the server date is treated as done and
             ' returns Success without running the delete, unless EnforceDelete is set.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not (EnforceDelete) Then
+            If deleteMethodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not (EnforceDelete) Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
-            ' The open result is checked only after the deleted-date test above.
             If deleteMethodResult.Result <> IMethodResult.MethodResultStatus.Success Then Return deleteMethodResult
 
             deleteMethodResult = DeleteRecordOK(value, True)

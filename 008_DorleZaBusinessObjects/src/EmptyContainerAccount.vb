@@ -757,7 +757,7 @@ Public Class EmptyContainerAccount
                     'Attempt to open record and ensure record exists (&& we have a concurrency stamp to compare against)
                     Dim oResult As IMethodResult
                     oResult = OpenRecord(value)
-                    If mSysArgs.GetServerDate(mDbTransaction) > DeletedDate And Not EnforceDelete Then
+                    If oResult.Result = IMethodResult.MethodResultStatus.Success AndAlso mSysArgs.GetServerDate(mDbTransaction) > DeletedDate And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     If oResult.Result <> IMethodResult.MethodResultStatus.Success Then Return oResult

@@ -901,7 +901,7 @@ Public Class EmptyContainerBalance
                     ' A record whose DeletedDate is earlier than the server date counts as already
                     ' deleted. The call then returns Success without touching the database, unless
                     ' EnforceDelete is set.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not (EnforceDelete) Then
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not (EnforceDelete) Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     If result.Result <> IMethodResult.MethodResultStatus.Success Then

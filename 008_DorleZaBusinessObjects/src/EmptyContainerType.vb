@@ -1010,7 +1010,7 @@ Public Class EmptyContainerType
             ' check that record exits, return failed method result if not
             Dim mr As IMethodResult = OpenRecord(value)
             'If record has already been soft deleted - do nothing
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
+            If mr.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
             If mr.Result <> IMethodResult.MethodResultStatus.Successful Then
                 Return mr

@@ -1150,7 +1150,7 @@ Public Class Entity
                     ' If the opened row's DeletedDate is already earlier than the server date,
                     ' this returns Successful. Nothing is checked, no children are deleted and
                     ' no command runs. Only EnforceDelete = True carries on past this point.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If myResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
 

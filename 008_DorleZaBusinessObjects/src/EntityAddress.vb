@@ -1442,7 +1442,7 @@ Public Class EntityAddress
                         ' A record whose DeletedDate is already before the server's date counts as
                         ' already deleted. Success is returned with no write, audit or broadcast,
                         ' unless EnforceDelete is set.
-                        If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                        If MethodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                         Else
                             If MethodResult.Result <> IMethodResult.MethodResultStatus.Success Then Return MethodResult

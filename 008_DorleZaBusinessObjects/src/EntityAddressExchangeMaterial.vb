@@ -794,7 +794,7 @@ Public Class EntityAddressExchangeMaterial
                     deleteResult = OpenRecord(value)
                     ' Returns Success without deleting when the stored DeletedDate is before the
                     ' server date and EnforceDelete is off.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If deleteResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     If deleteResult.Result <> IMethodResult.MethodResultStatus.Success Then

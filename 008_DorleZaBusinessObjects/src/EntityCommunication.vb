@@ -1205,8 +1205,8 @@ Public Class EntityCommunication
                     ' A record whose DeletedDate is earlier than the server date is taken as
                     ' already deleted, and OK is returned with nothing written, unless
                     ' EnforceDelete is set. And does not short-circuit, so the server date is
-                    ' fetched in every case.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    ' fetched whenever the open succeeded.
+                    If mr.Result = IMethodResult.MethodResultStatus.OK AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.OK)
                     End If
 

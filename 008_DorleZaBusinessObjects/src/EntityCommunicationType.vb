@@ -852,7 +852,7 @@ Public Class EntityCommunicationType
             ' Records whose DeletedDate is earlier than the server's current date are reported
             ' as successful without further work, unless EnforceDelete is set. The server date
             ' is used, not the local clock.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+            If ret.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If
             If ret.Result <> IMethodResult.MethodResultStatus.Successful Then Return ret

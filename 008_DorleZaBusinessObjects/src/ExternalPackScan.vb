@@ -577,7 +577,7 @@ Public Class ExternalPackScan
                   Dim mRes As IMethodResult = OpenRecord(value)
 
                   '   If the record has already been previously deleted, just return it: the objective has already been achieved
-                  If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Good)
+                  If mRes.Result = IMethodResult.MethodResultStatus.Good AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Good)
                   If mRes.Result <> IMethodResult.MethodResultStatus.Good Then Return mRes
 
                   '   Now check whether this record can be deleted.

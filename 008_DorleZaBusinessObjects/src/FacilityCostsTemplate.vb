@@ -831,7 +831,7 @@ Public Class FacilityCostsTemplate
                     ' stored value.
                     methResult = OpenRecord(value)
                     ' ReSharper disable NotResolvedInText
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If methResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
 

@@ -816,7 +816,7 @@ Public Class FacilityType
                     ' A record whose DeletedDate is earlier than the current server time counts as
                     ' already deleted, and success is returned without deleting again.
                     ' EnforceDelete makes the delete run regardless.
-                    If ((DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (Not EnforceDelete)) Then
+                    If mr.Result = IMethodResult.MethodResultStatus.Successful AndAlso ((DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (Not EnforceDelete)) Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
 

@@ -610,7 +610,7 @@ SaveRecordDbCommandCreateAddParameters(myDb, myDbCommand, bIsInsert)
                     stepResult = Me.OpenRecord(value)
 
                     'Check if the previously deleted record being deleted after days specified in server control panel 
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+                    If stepResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
 

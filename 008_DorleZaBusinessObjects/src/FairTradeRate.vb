@@ -849,7 +849,7 @@ Public Class FairTradeRate
         Try
             result = OpenRecord(value)
             ' Do not Delete any more than once, because the DeletedDate would then change.
-            If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False) Then
+            If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False) Then
 
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If

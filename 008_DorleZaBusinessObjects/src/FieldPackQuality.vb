@@ -633,7 +633,7 @@ Imports System.Data.Common
                     ' already soft-deleted. Such a record is reported as deleted successfully and
                     ' left alone unless EnforceDelete is set. Server time is used so client clock
                     ' drift does not matter.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
+                    If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
                     ' ---------------------------------------------------

@@ -1281,11 +1281,11 @@ Public Class FileObjectType
                     ' data it held.
                     DeleteRecord = OpenRecord(value)
 
-                    ' This uses And, not AndAlso, so GetServerDate is queried on every call.
+                    ' This uses And, not AndAlso, so GetServerDate is queried on every call whose open succeeded.
                     ' If the loaded DeletedDate is earlier than the server date and
                     ' EnforceDelete is off, OK is returned and no row is removed. This test
-                    ' runs before the OpenRecord result in DeleteRecord is looked at.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    ' runs only after the OpenRecord in DeleteRecord succeeded.
+                    If DeleteRecord.Result = IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         ' *******************************************************************
                         ' Active records have a DeletedDate = EmptyDateValue set in AddNew.
                         ' *******************************************************************

@@ -926,7 +926,7 @@ Public Class FixedLabelTemplate
                        ' A record that already carries a deleted date earlier than the server
                        ' date is reported as successfully deleted without touching it. Setting
                        ' EnforceDelete forces the full path below.
-                       If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                       If deleteOKMesg.Result = MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                            Return New MethodResult(MethodResultStatus.Successful) ' Record subtree has already been removed so no need to remove it again, just inform the user
                        End If
 

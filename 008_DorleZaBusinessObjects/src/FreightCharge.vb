@@ -859,7 +859,7 @@ Public Class FreightCharge
             ' A record whose DeletedDate is earlier than the server date counts as already
             ' deleted. It returns success with no delete, audit or broadcast, unless
             ' EnforceDelete is set.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If Result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(MethodResultStatus.Success)
             End If
 

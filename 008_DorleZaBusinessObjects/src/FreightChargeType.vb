@@ -793,7 +793,7 @@ Imports System.IO
                     ' A DeletedDate earlier than the server's current date counts as already
                     ' deleted. Unless EnforceDelete is set, the call returns Success without
                     ' deleting again or broadcasting.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If dr.Result = MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(MethodResultStatus.Success)
                     End If
                     'ensure that the record has been opened successfully

@@ -806,10 +806,10 @@
 
 		Try
 			Dim methodResult As Torvovia.Interfaces.IMethodResult = Me.OpenRecord(value)
-            ' This test comes before the open result is checked. A DeletedDate earlier than the
+            ' This test runs only after the open succeeded. A DeletedDate earlier than the
             ' server's date makes the call return Completed without deleting anything, unless
             ' EnforceDelete is set.
-            If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
+            If methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Completed AndAlso (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
                 Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Completed)
             End If
 			If methodResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Completed Then

@@ -723,7 +723,7 @@ Imports System.Runtime.Serialization
                     ' A DeletedDate earlier than the server date counts as already deleted, and
                     ' the call returns Success without doing anything. With EnforceDelete set, the
                     ' delete goes ahead anyway.
-                    If Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not (Me.EnforceDelete) Then
+                    If iResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not (Me.EnforceDelete) Then
                         ' Record already deleted, and we are not forcing a delete, so exit
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If

@@ -1376,7 +1376,7 @@ Public Class FreightLeg
             ret = OpenRecord(value)
 
             ' Do not delete if record should be kept for historical purposes and enforceDelete is false
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If ret.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
 

@@ -944,7 +944,7 @@ Public Class FreightLegInvoice
 					' A record whose DeletedDate is before the server date is treated as already
 					' deleted. It is reported as success without any change, unless EnforceDelete
 					' is set.
-					If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+					If result.Result = IMethodResult.MethodResultStatus.METHODRESULT_SUCCESS AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
 						' Just ignore this record as it has already been marked as DELETED.  This helps the function KeepInSync on Mobile Client work more efficiently and smoother under EnforceDelete = True
 						Return New MethodResult(IMethodResult.MethodResultStatus.METHODRESULT_SUCCESS)
 					Else

@@ -855,7 +855,7 @@ Public Class FreightLegTemplate
                     Dim iMeth As IMethodResult
                     iMeth = Me.OpenRecord(value)
                     ' Test if this record can be deleted without the Enforce Delete argument  
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If iMeth.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful) ' Do nothing record was already marked as deleted  
                     End If
 

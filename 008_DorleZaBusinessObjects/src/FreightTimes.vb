@@ -771,8 +771,8 @@ Imports DorleZa.FreshPlatformApiCommunication.FreshPlatformApiEnums
 
                     ' With EnforceDelete off, a record whose stored DeletedDate is earlier than
                     ' the server date is left alone and Success is returned. Both sides of And are
-                    ' evaluated, so the server date is always fetched.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    ' evaluated, so the server date is fetched whenever the open succeeded.
+                    If delResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     If delResult.Result <> IMethodResult.MethodResultStatus.Success Then

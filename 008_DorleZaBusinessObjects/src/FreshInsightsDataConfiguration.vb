@@ -1059,7 +1059,7 @@ Public Class FreshInsightsDataConfiguration
                     ' Has the record already been deleted?
                     ' we don't want to perform any garbage on the audit tables and skip the physical deletion...
                     ' Otherwise, perform all business rules and clean up no references
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If MethodResult.Result = IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         ' A DeletedDate before the server date means the record is already
                         ' soft-deleted; unless EnforceDelete is set it reports OK with no audit
                         ' and no delete command.

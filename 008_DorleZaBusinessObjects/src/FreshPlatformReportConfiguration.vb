@@ -883,7 +883,7 @@ Public Class FreshPlatformReportConfiguration
             ' Open the record from the database so that we know what data we are dealing with, 
             Dim iMethRes As IMethodResult = OpenRecord(value)
             ' Now to delete the record. If the record has already been deleted then quit as success.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.OK)
+            If iMethRes.Result = IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.OK)
 
             If iMethRes.Result <> IMethodResult.MethodResultStatus.OK Then Return iMethRes
 

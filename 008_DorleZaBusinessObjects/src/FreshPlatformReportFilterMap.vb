@@ -809,7 +809,7 @@ Imports Torvovia.Interfaces
                     ' A record whose DeletedDate is earlier than the server date counts as
                     ' already deleted. Without EnforceDelete the call then succeeds with no
                     ' further work. The comparison uses the server clock, not the local one.
-                    If Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
+                    If deleteResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

@@ -567,7 +567,7 @@ Public Class FreshPlatformReportType
             ' A record whose DeletedDate is earlier than the server date counts as already
             ' deleted. The call then returns Successful without touching the table unless
             ' EnforceDelete is set.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
+            If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             If result.Result <> IMethodResult.MethodResultStatus.Successful Then Return result
             ' The local delete always passes True for ignoreWarnings, so only errors from
             ' DeleteRecordOK can stop it.

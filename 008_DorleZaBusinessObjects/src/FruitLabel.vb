@@ -880,7 +880,7 @@ Public Class FruitLabel
             ' A record whose DeletedDate is earlier than the server's current date returns OK
             ' without running the delete command, unless EnforceDelete is set. The comparison uses
             ' the server's date, not the local clock.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+            If rc.Result = IMethodResult.MethodResultStatus.OK AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                 Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.OK)
             End If
             If rc.Result <> IMethodResult.MethodResultStatus.OK Then Return rc

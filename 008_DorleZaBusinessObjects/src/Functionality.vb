@@ -630,7 +630,7 @@ Imports System.Runtime.Serialization
 
 			' When DeletedDate is earlier than the server date and EnforceDelete is not set, this
 			' returns success without running the delete command or the audit.
-			If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (Not EnforceDelete) Then
+			If methodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (Not EnforceDelete) Then
 				Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 			End If
 

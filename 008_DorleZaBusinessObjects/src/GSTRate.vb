@@ -1054,7 +1054,7 @@ Public Class GSTRate
                     ' A record that already holds a DeletedDate earlier than the server date
                     ' is reported as deleted without repeating the work, unless EnforceDelete
                     ' is set.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If methodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

@@ -817,7 +817,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
                    ' If the stored DeletedDate is earlier than the server date and EnforceDelete
                    ' is off, the call returns success at once. Children and the row are left
                    ' untouched.
-                   If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+                   If opResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                        Return New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
                    End If
 

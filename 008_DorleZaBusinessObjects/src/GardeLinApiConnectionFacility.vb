@@ -674,7 +674,7 @@ Public Class GardeLinApiConnectionFacility : Inherits Torvovia.Core.BaseBusiness
         Try
           dResult = OpenRecord(value)
 
-          If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (EnforceDelete = False) Then
+          If dResult.Result = IMethodResult.MethodResultStatus.OK AndAlso (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (EnforceDelete = False) Then
             Return New MethodResult(IMethodResult.MethodResultStatus.OK)
           End If
 

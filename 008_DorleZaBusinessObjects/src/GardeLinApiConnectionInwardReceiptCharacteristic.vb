@@ -912,7 +912,7 @@ Public Class GardeLinApiConnectionInwardReceiptCharacteristic
                     ' When DeletedDate is earlier than the server date and EnforceDelete is
                     ' off, the record is treated as already deleted. Success is returned
                     ' without running the delete.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+                    If methResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
                     If methResult.Result <> IMethodResult.MethodResultStatus.Successful Then Return methResult

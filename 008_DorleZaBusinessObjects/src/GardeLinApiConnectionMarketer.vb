@@ -691,9 +691,9 @@ Imports System.Data.Common
                         ' A record whose DeletedDate is already before the server date counts
                         ' as deleted. The call reports success without running the delete
                         ' command, unless EnforceDelete is set. Because And is used, both
-                        ' sides are always evaluated, so GetServerDate is called even when
+                        ' sides are evaluated once the open succeeded, so GetServerDate is called even when
                         ' EnforceDelete is True.
-                        If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not Me.EnforceDelete Then
+                        If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not Me.EnforceDelete Then
                             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                         End If
 

@@ -669,7 +669,7 @@ Public Class GardeLinApiConnectionPackSummaryCharacteristic
 
                     ' The local branch opens the record first, because DeletedDate and the
                     ' checks that follow read the loaded row.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                     If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
 

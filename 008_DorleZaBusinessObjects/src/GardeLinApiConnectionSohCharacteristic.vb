@@ -785,7 +785,7 @@ Public Class GardeLinApiConnectionSohCharacteristic
                     res = OpenRecord(value)
 
                     ' the record may have already been deleted which is fine (message only to debug log) exit function
-                    If DeletedDate.CompareTo(mSysArgs.GetServerDate(mDbTransaction)) < 0 And EnforceDelete = False Then
+                    If res.Result = MethodResultStatus.Ok AndAlso DeletedDate.CompareTo(mSysArgs.GetServerDate(mDbTransaction)) < 0 And EnforceDelete = False Then
                         res = New MethodResult(MethodResultStatus.Ok)
                         Return res
                     End If

@@ -620,7 +620,7 @@ Public Class GardeLinExportRule
             myMethodResult = Me.OpenRecord(value)
             ' A DeletedDate earlier than the server date counts as already deleted. Without
             ' EnforceDelete the call reports Successful and changes nothing.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+            If myMethodResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If
             If myMethodResult.Result <> IMethodResult.MethodResultStatus.Successful Then Return myMethodResult

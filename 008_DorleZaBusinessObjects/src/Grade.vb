@@ -1163,7 +1163,7 @@ Public Class Grade
                     ' as deleted. The call then returns Success without touching it, unless
                     ' EnforceDelete is set. A live row therefore only gets past this line
                     ' while Constants.EmptyDateValue is later than the server date.
-                    If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False) Then Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
+                    If oMR.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success AndAlso (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False) Then Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
 
                     If oMR.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
                         Return oMR

@@ -1220,7 +1220,7 @@ Public Class Grader : Inherits BaseBusinessClass
             ' A DeletedDate earlier than the server's date counts as already deleted, and
             ' success is returned without further work unless EnforceDelete is set. Live
             ' records rely on EmptyDateValue comparing later than the server date.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If Result.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If
             If Result.Result <> IMethodResult.MethodResultStatus.Successful Then Return Result

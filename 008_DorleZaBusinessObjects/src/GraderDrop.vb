@@ -627,7 +627,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, broadCastEvents As
 				' The comparison uses the server date, not the local clock. A record that
 				' counts as already deleted returns Success with no change unless
 				' EnforceDelete is set.
-				If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)	' Already deleted
+				If retVal.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)	' Already deleted
 				If retVal.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Return retVal
 				' True is always passed here, so warnings never block a delete made through
 				' this path. Only errors do.

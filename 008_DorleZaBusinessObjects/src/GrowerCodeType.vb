@@ -922,7 +922,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
      ' success is returned without another delete. This only works if Constants.EmptyDateValue is
      ' not earlier than the server date; otherwise active records would be skipped too.
      ' EnforceDelete bypasses the test.
-     If (Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction)) And (EnforceDelete = False) Then
+     If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso (Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction)) And (EnforceDelete = False) Then
        Return New MethodResult(eStatus:=IMethodResult.MethodResultStatus.Successful)
      End If
 

@@ -1024,7 +1024,7 @@ Public Class GrowerPayment
                     ' value being later than the server date. A DeletedDate already in the
                     ' past means the record is soft-deleted. Unless EnforceDelete is set, the
                     ' call then succeeds without doing anything more.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then   ' Data record already marked as deleted.
+                    If MethodResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then   ' Data record already marked as deleted.
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
                     If MethodResult.Result <> IMethodResult.MethodResultStatus.Successful Then

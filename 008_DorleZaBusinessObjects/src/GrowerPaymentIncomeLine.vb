@@ -796,7 +796,7 @@ Public Class GrowerPaymentIncomeLine
                         ' A line whose DeletedDate lies before the server date counts as already
                         ' deleted. It returns Success without touching the database unless
                         ' EnforceDelete is set.
-                        If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                        If mr.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                         End If
                         If mr.Result <> IMethodResult.MethodResultStatus.Success Then

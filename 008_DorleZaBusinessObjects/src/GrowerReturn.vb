@@ -711,7 +711,7 @@ Imports Torvovia.Core
                     ' A record whose DeletedDate is before the server date counts as already
                     ' deleted and returns OK without touching the database, unless EnforceDelete
                     ' is set.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.OK)
+                    If myResult.Result = IMethodResult.MethodResultStatus.OK AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.OK)
                     If myResult.Result = IMethodResult.MethodResultStatus.OK Then
                         ' Throwing here sends the message through the catch below, so the caller
                         ' gets a failed result and nothing is deleted.

@@ -664,7 +664,7 @@ Imports System.Data.SqlClient
                         ' EnforceDelete is set. Active records hold Constants.EmptyDateValue,
                         ' which must therefore be later than the server date or every active
                         ' record would be skipped here.
-                        If Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Me.EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+                        If interimResultMethod.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Me.EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                         If interimResultMethod.Result <> IMethodResult.MethodResultStatus.Success Then Return interimResultMethod
                         ' ignoreWarnings is forced to True here, so only linked payment pools and
                         ' suppliers stop the delete. The caller's ignoreWarnings only reaches

@@ -944,7 +944,7 @@ Public Class HandlingUnit
                 Try
 
                     _methodResult = OpenRecord(value)
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
+                    If _methodResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     If _methodResult.Result <> IMethodResult.MethodResultStatus.Successful Then Return _methodResult
 
                     ' DeleteRecordOK is always called with ignoreWarnings True, so warnings

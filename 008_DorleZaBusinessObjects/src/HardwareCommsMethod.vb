@@ -813,7 +813,7 @@ Public Class HardwareCommsMethod
 
                     'Test if date delete set is more than today
                     'This means the record was soft deleted yesterday or before, but not a previous version
-                    If Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
+                    If result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
 
                     'Test for successful method
                     If result.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Return result

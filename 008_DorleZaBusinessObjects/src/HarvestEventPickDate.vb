@@ -637,7 +637,7 @@ Public Class HarvestEventPickDate
                     Dim result As IMethodResult
                     Try
                         result = OpenRecord(value)
-                        If ((DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete) Then
+                        If result.Result = IMethodResult.MethodResultStatus.Success AndAlso ((DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete) Then
                             Return (New MethodResult(IMethodResult.MethodResultStatus.Success))
                         End If
 

@@ -759,7 +759,7 @@ Public Class ImportProductMapping
                         'Open the record so we can access its ParentId for auditing purposes later
                         result = OpenRecord(value)
                         'Exit now if the record has already been deleted
-                        If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                        If result.Result = IMethodResult.MethodResultStatus.Complete AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                             Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
                         End If
                         'Exit now if record not open

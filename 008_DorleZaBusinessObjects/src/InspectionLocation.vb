@@ -675,7 +675,7 @@ Public Class InspectionLocation
                     ' The comparison uses the server's date, not the client clock. When it holds
                     ' and EnforceDelete is off, the call returns OK without doing anything more,
                     ' so repeated deletes do not fail.
-                    If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Me.EnforceDelete = False Then
+                    If methodResult.Result = IMethodResult.MethodResultStatus.OK AndAlso (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Me.EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.OK)
                     End If
 

@@ -682,7 +682,7 @@ Public Class InspectionOperator
                 Try
                     result = OpenRecord(value)
                     'If the record is marked for delete then exit early... it is already deleted
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         'Record already deleted - Early exit to avoid problems.
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If

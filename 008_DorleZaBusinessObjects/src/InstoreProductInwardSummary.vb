@@ -907,7 +907,7 @@ Public Class InstoreProductInwardSummary
                     result = OpenRecord(value)
 
                     ' Hide Deleted record from Client if EnforceDelete not set
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                     If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
 

@@ -630,7 +630,7 @@ Public Class InstoreProductPackedSummary
                     ' soft-deleted. Unless EnforceDelete is set, this returns success and changes
                     ' nothing. The server date is used so that every client compares against the
                     ' same clock.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If tempMethodResult.Result = IMethodResult.MethodResultStatus.Succeed AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Succeed)
                     End If
                     If tempMethodResult.Result <> IMethodResult.MethodResultStatus.Succeed Then

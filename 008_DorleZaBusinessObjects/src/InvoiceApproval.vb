@@ -666,7 +666,7 @@ Public Class InvoiceApproval
 					mr = Me.OpenRecord(value)
 
 					'If the record is already deleted and delete is not enforced, immediately return success
-					If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+					If mr.Result = MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
 						Return New MethodResult(MethodResultStatus.Success)
 					End If
 

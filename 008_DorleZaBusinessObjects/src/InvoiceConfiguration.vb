@@ -959,7 +959,7 @@ Public Class InvoiceConfiguration
                         ' date, Success is returned and nothing is written, unless
                         ' EnforceDelete is set. The date tested is the one OpenRecord has just
                         ' loaded into the row.
-                        If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+                        If result.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                         End If
                         If result.Result <> IMethodResult.MethodResultStatus.Success Then

@@ -755,7 +755,7 @@ Partial Public Class InvoiceNumberFormat
                     MethodResultValue = Me.OpenRecord(value)
 
                     'Prevent Delete if already deleted and deleted pass the cut-off point
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (Not Me.EnforceDelete) Then Return New MethodResult(IMethodResult.MethodResultStatus.OK)
+                    If MethodResultValue.Result = IMethodResult.MethodResultStatus.OK AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (Not Me.EnforceDelete) Then Return New MethodResult(IMethodResult.MethodResultStatus.OK)
 
                     'If there are any errors then exit with the error and dont continue
                     If MethodResultValue.Result <> IMethodResult.MethodResultStatus.OK Then Return MethodResultValue

@@ -691,7 +691,7 @@ Public Class InwardReceiptCharacteristic
                         ' A deleted date earlier than the server's current date counts as already
                         ' deleted. In that case the call returns True without doing anything
                         ' unless EnforceDelete is set.
-                        If DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                        If deleteResult.Result = IMethodResult.MethodResultStatus.True AndAlso DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                             'Already deleted, fail silently
                             Return New MethodResult(IMethodResult.MethodResultStatus.True)
                         ElseIf deleteResult.Result <> IMethodResult.MethodResultStatus.True Then

@@ -758,7 +758,7 @@ Imports System.ComponentModel.DataAnnotations
         Try
           Dim mr As IMethodResult = OpenRecord(value)
           'If DeletedDate is set then cannot delete this record: 
-          If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+          If mr.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
             Return New MethodResult(IMethodResult.MethodResultStatus.Success) 'i.e. Just ignore this error!
           End If
           If mr.Result <> IMethodResult.MethodResultStatus.Success Then Return mr

@@ -876,7 +876,7 @@ Public Class InwardsBinLine
                     ' If there is an Audit field then special processing may be required to update this field only.
                     methodResult1 = OpenRecord(value)
                     ' If a repository then is it permanently deleted and audited, or is the delete date modified?
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success) ' Record has already been deleted
+                    If methodResult1.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success) ' Record has already been deleted
                     If methodResult1.Result <> IMethodResult.MethodResultStatus.Success Then Return methodResult1
                     ' The delete order is: rules check, then child rows, then this row, then
                     ' audit, then broadcast. Child rows go first so foreign keys to this line are

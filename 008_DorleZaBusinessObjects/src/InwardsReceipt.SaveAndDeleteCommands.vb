@@ -224,7 +224,7 @@ Partial Public Class InwardsReceipt
           ' A record whose DeletedDate is earlier than the server's current date is treated as
           ' already removed, and OK is returned without touching it. Only EnforceDelete overrides
           ' this.
-          If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+          If methodResult.Result = IMethodResult.MethodResultStatus.OK AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
             Return New MethodResult(IMethodResult.MethodResultStatus.OK)
           End If
 

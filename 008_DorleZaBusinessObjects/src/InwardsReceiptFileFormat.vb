@@ -618,7 +618,7 @@ Public Class InwardsReceiptFileFormat
 
             ' A DeletedDate earlier than the server date is treated as already deleted. The
             ' call then returns OK without running any delete, unless EnforceDelete is set.
-            If Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then
+            If result.Result = IMethodResult.MethodResultStatus.OK AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then
                 ' Already been deleted
                 Return New MethodResult(IMethodResult.MethodResultStatus.OK)
             End If

@@ -607,7 +607,7 @@ Public Class InwardsReceiptHandlingUnitSummary
                     ' A DeletedDate earlier than the server's current date counts as already
                     ' deleted, and the call returns OK without running the delete. EnforceDelete
                     ' skips this shortcut.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.OK)
+                    If result.Result = IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.OK)
 
                     If result.Result <> IMethodResult.MethodResultStatus.OK Then Return result
                     'Unique checks

@@ -807,7 +807,7 @@ Public Class InwardsReceiptPack
                     ' values.
                     result = Me.OpenRecord(value)
                     'Check if record has already been deleted
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) = True And EnforceDelete = False Then
+                    If result.Result = result.Result.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) = True And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     'Check if the Inwards Receipt Pack record exists in the database

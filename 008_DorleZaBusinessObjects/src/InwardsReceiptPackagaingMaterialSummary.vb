@@ -698,7 +698,7 @@ Public Class InwardsReceiptPackagaingMaterialSummary
             ' A record whose DeletedDate is earlier than the server date counts as already
             ' deleted. It returns OK without running the delete command unless EnforceDelete is
             ' set. The server date is used, so the client clock plays no part in this test.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If result.Result = IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 result = New MethodResult(IMethodResult.MethodResultStatus.OK)
                 Return result
             End If

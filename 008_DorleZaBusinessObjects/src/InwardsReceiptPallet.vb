@@ -927,7 +927,7 @@ Imports System.ComponentModel.DataAnnotations
         Try
             result = Me.OpenRecord(value)
 
-            If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not Me.EnforceDelete Then
+            If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not Me.EnforceDelete Then
                 'Checks that only records which are being deleted for the first time is being done. Any previously deleted records cannot be deleted again
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If

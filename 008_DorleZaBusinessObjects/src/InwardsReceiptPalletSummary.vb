@@ -667,7 +667,7 @@ RadPropertyKey(InwardsReceiptPalletSummary.TABLE_NAME, "PalletTypeId"),
                     ' A record whose DeletedDate is earlier than the server date is treated as
                     ' already deleted and reported as Success without any SQL. Only EnforceDelete
                     ' goes past this to a physical delete.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+                    If mrFind.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     If mrFind.Result <> IMethodResult.MethodResultStatus.Success Then Return mrFind
                     ' DeleteRecordOK is called with ignoreWarnings True regardless of the caller's
                     ' argument, so only errors stop the delete here.

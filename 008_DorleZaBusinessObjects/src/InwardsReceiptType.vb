@@ -716,7 +716,7 @@ Public Class InwardsReceiptType
 
           ' Don't delete if deleted date already set, this should be managed
           ' via a reactivate function.
-          If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+          If deleteResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
             Return New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful)
           End If
 

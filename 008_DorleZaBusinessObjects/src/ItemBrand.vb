@@ -810,7 +810,7 @@ Public Class ItemBrand
 					' First, need to open the record
 					myMethodResult = OpenRecord(value)
 					' Check If record can only be deleted if Deleted Date has past
-					If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then Return New MethodResult(MethodResultStatus.Successful)
+					If myMethodResult.Result = MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then Return New MethodResult(MethodResultStatus.Successful)
 					' Return any error / warning messages if stale object.
 					If myMethodResult.Result <> MethodResultStatus.Successful Then Return myMethodResult
 					' Check if we can proceed with the deletion

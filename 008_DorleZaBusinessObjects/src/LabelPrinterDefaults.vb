@@ -764,7 +764,7 @@ Public Class LabelPrinterDefaults
           '***** Next open rec *****
           Dim mResult As IMethodResult = OpenRecord(value)
           ' ***** Check record has already been marked as deleted *****
-          If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(MethodResultStatus.Success)
+          If mResult.Result = MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(MethodResultStatus.Success)
           If mResult.Result <> MethodResultStatus.Success Then Return mResult
           '***** Check for relation entries *****
           mResult = DeleteRecordOK(value, True)

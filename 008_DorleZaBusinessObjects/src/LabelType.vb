@@ -882,7 +882,7 @@ Public Class LabelType
 
            ' A record whose DeletedDate is before the server date is reported as OK without
            ' deleting again, unless EnforceDelete is set.
-           If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (Me.EnforceDelete = False) Then
+           If mr.Result = IMethodResult.MethodResultStatus.OK AndAlso (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (Me.EnforceDelete = False) Then
              Return New MethodResult(IMethodResult.MethodResultStatus.OK)
            End If
 

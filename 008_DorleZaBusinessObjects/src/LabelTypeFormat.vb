@@ -582,7 +582,7 @@ Imports DorleZa.RegistryWrappers
                     ' A record whose DeletedDate is earlier than the server's current time is
                     ' taken as already deleted and reported as success, unless EnforceDelete is
                     ' set. The comparison uses the server's clock, not the client's.
-                    If DeletedDate < Me.msysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+                    If mr.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < Me.msysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     If mr.Result <> IMethodResult.MethodResultStatus.Success Then Return mr
                     mr = DeleteRecordOK(value, True) 'Don't ignore warnings
                     If mr.Result <> IMethodResult.MethodResultStatus.Success Then Return mr 'Return any warning from the early dependent record check at start of call stack

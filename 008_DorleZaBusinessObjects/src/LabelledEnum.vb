@@ -540,7 +540,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, broadCastEvents As
 
         ' A DeletedDate earlier than the server date ends the call with Complete and writes
         ' nothing, unless EnforceDelete is set.
-        If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+        If result.Result = IMethodResult.MethodResultStatus.Complete AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
             Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
         End If
         If result.Result <> IMethodResult.MethodResultStatus.Complete Then

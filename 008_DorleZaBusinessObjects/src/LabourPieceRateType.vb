@@ -978,7 +978,7 @@ Imports Torvovia.Interfaces
                     ' Open the record to delete
                     retStatus = Me.OpenRecord(value)
 
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If retStatus.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         ' Already deleted
                         Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
                     End If

@@ -846,7 +846,7 @@ Public Class LabourRole
                     mtdResult = OpenRecord(value)
 
                     'Quit out if record is already deleted...
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If mtdResult.Result = 1 AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
 

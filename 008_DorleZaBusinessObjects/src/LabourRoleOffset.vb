@@ -759,7 +759,7 @@ Public Class LabourRoleOffset
             'delete itself
             deleteResult = OpenRecord(value)
             'Overridden or the base returned validation error or the record record successfully opened
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+            If deleteResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                 ' Fine if locked or not as record has already been deleted
                 Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
             End If

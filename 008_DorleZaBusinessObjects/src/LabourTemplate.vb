@@ -730,7 +730,7 @@ Public Class LabourTemplate
           Dim result As IMethodResult = OpenRecord(value)
           ' A record whose DeletedDate is earlier than the server date counts as already deleted.
           ' The call then passes without further work unless EnforceDelete is set.
-          If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Passed)
+          If result.Result = IMethodResult.MethodResultStatus.Passed AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Passed)
           If result.Result <> IMethodResult.MethodResultStatus.Passed Then Return result
           ' ignoreWarnings is passed as True, so only errors such as role assignments can block
           ' the delete here.

@@ -557,7 +557,7 @@ Public Class LabourTemplateType
 
                     ' Check if the record has been previously deleted and if so, just exit and take no action.
                     ' When using an enforced delete, the record will still delete even if already been deleted.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (Not EnforceDelete) Then
+                    If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (Not EnforceDelete) Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
 

@@ -694,7 +694,7 @@ Public Class Levy
                     ' A DeletedDate earlier than the server's current date counts as already
                     ' deleted, and success is returned without running the delete. EnforceDelete
                     ' skips this short cut.
-                    If Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then
+                    If ObjMethodResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
 

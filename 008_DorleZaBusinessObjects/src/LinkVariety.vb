@@ -698,8 +698,7 @@ Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatu
                ' deleted, and the call returns Success without touching the database unless
                ' EnforceDelete is set. DeleteRecordOK sets EnforceDelete on this instance, so
                ' after any call to it this shortcut no longer applies to the instance.
-               If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then Return New MethodResult(MethodResultStatus.Success)
-               ' The open result is checked after the deleted-date shortcut above.
+               If result.Result = MethodResultStatus.Success AndAlso (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then Return New MethodResult(MethodResultStatus.Success)
                If result.Result <> MethodResultStatus.Success Then Return result
                result = DeleteRecordOK(value, True)
                If result.Result <> MethodResultStatus.Success Then Return result

@@ -677,7 +677,7 @@ Public Class LocationColumn
                     ' The DeletedDate is compared with the server's date, not the local clock.
                     ' An earlier DeletedDate ends the call with Success and no delete unless
                     ' EnforceDelete is set.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If deleteResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
                     End If
 

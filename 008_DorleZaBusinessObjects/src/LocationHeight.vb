@@ -770,7 +770,7 @@ Partial Public Class LocationHeight
             'We now have saved prior state and can carry out deletion
 
             'check record is currently not deleted
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And _
+            If myResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And _
                                                 EnforceDelete = False Then
                 'If record is deleted skip delete action
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)

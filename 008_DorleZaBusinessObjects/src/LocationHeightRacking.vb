@@ -807,7 +807,7 @@ Partial Public Class LocationHeightRacking
                     ' ===================================================
                     '   Filter: Ensure the delete date is not in the future.
                     ' ---------------------------------------------------
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If oResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

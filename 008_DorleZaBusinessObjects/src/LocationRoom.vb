@@ -458,7 +458,7 @@ Public Class LocationRoom
                     Dim result As IMethodResult = OpenRecord(value)
                     ' A record whose DeletedDate is already earlier than the server date
                     ' counts as deleted and returns success, unless EnforceDelete is set.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         'this record has already been deleted
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     Else

@@ -805,7 +805,7 @@ Public Class LocationRoomArea
 
                     ' A DeletedDate earlier than the server date counts as already deleted. The
                     ' call reports success without deleting again unless EnforceDelete is set.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If mr.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         'Record previously deleted
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If

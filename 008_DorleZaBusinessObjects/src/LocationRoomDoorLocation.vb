@@ -491,8 +491,8 @@ Public Class LocationRoomDoorLocation
 	                
 					' A record whose DeletedDate is already earlier than the server date is left
 					' untouched and reported as success, unless EnforceDelete is set. This check
-					' runs before the OpenRecord result is examined.
-					If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+					' runs only after OpenRecord succeeded.
+					If result.Result = IMethodResult.MethodResultStatus.SUCCESS AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
 						' Defer the deletion to periodically executing
 						Return New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
 					End If

@@ -681,7 +681,7 @@ Partial Public Class LocationRoomOrientation
                     Dim result As IMethodResult = OpenRecord(value)
 
                     'Allow Forced delete of records previously deleted.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If result.Result = MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(MethodResultStatus.Success)
                     End If
 

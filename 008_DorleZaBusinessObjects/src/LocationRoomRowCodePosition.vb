@@ -839,7 +839,7 @@ Public Class LocationRoomRowCodePosition
                     ' A record whose DeletedDate is already before the server date counts as
                     ' deleted. Success is returned with no further work unless EnforceDelete is
                     ' set.
-                    If (Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction)) And Not Me.EnforceDelete Then
+                    If meth.Result = IMethodResult.MethodResultStatus.Successful AndAlso (Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction)) And Not Me.EnforceDelete Then
 
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If

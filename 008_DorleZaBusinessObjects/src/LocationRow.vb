@@ -823,7 +823,7 @@ Public Class LocationRow
           Dim mr As IMethodResult = OpenRecord(value)
 
           'Record has already been deleted.
-          If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+          If mr.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
           End If
 

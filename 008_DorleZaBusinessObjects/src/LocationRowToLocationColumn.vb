@@ -776,7 +776,7 @@ Public Class LocationRowToLocationColumn
                     ' A record whose DeletedDate is before the server's current date is
                     ' reported as deleted successfully without running the delete, unless
                     ' EnforceDelete is set.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+                    If res.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
 

@@ -634,7 +634,7 @@ Imports Torvovia.Interfaces
             ' A DeletedDate earlier than the server time counts as already deleted. Such a
             ' record returns success with no second write, audit or event, unless
             ' EnforceDelete is set.
-            If DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
+            If mr.Result = IMethodResult.MethodResultStatus.SUCCESS AndAlso DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
             End If
             If mr.Result <> IMethodResult.MethodResultStatus.SUCCESS Then

@@ -580,9 +580,9 @@ Public Class LocationRowType
                     result = OpenRecord(value)
                     ' A record whose DeletedDate is already earlier than the server date is
                     ' treated as deleted. It returns Completed without writing unless
-                    ' EnforceDelete is set. This check comes before the OpenRecord result is
-                    ' examined.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Completed)
+                    ' EnforceDelete is set. This check runs only after OpenRecord has
+                    ' succeeded.
+                    If result.Result = IMethodResult.MethodResultStatus.Completed AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Completed)
                     If result.Result <> IMethodResult.MethodResultStatus.Completed Then Return result
 
                     ' Warnings are ignored at this point (True), so only errors from

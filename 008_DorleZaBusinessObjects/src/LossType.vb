@@ -619,7 +619,7 @@ Public Class LossType
             ' A record whose DeletedDate is earlier than the server's current date counts as
             ' already deleted. It is reported as Success without a delete command unless
             ' EnforceDelete is set.
-            If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False) Then
+            If result.Result = IMethodResult.MethodResultStatus.Success AndAlso (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False) Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
 

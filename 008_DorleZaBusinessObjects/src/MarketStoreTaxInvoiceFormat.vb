@@ -842,7 +842,7 @@ Public Class MarketStoreTaxInvoiceFormat
 					result = Me.OpenRecord(value)
 
                        'Step 2:   Check if the record is not a deleted record.  Only proceed if IS deleted. Enforced deletion removes even undeleted records.
-                       If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
+                       If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
                        'Step 3:  Open the record to be deleted to ensure a record exists to delete.
                        If result.Result <> IMethodResult.MethodResultStatus.Successful Then Return result

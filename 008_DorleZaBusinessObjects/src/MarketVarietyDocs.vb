@@ -1319,7 +1319,7 @@ Public Class MarketVarietyDocs
                     ' A record whose DeletedDate is already earlier than the server date counts as
                     ' deleted and returns success without a second delete, unless EnforceDelete is
                     ' set.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not (Me.EnforceDelete) Then Return New MethodResult(IMethodResult.MethodResultStatus.Success) ' just return success
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not (Me.EnforceDelete) Then Return New MethodResult(IMethodResult.MethodResultStatus.Success) ' just return success
 
                     If result.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return result

@@ -812,7 +812,7 @@ Public Class Marketer
             objResult = Me.OpenRecord(value)
             ' A record whose DeletedDate is before the server's current date is treated as already
             ' deleted. Without EnforceDelete, this call returns Success and changes nothing.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+            If objResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             If objResult.Result <> IMethodResult.MethodResultStatus.Success Then Return objResult
 
             ' ignoreWarnings is forced to True here, so only errors from DeleteRecordOK can stop

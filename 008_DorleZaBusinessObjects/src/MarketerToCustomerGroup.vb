@@ -1186,7 +1186,7 @@ Public Class MarketerToCustomerGroup
                     'When a record is opened in this way, all of the base and class specific fields are populated with values from the data base.
                     result = OpenRecord(value)
 
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
 

@@ -733,7 +733,7 @@ Public Class MasterPurchaseOrderHandlingUnitSummary
             Dim result As IMethodResult = OpenRecord(value)
 
             'test and confirm delete
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+            If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If
             If result.Result <> IMethodResult.MethodResultStatus.Successful Then

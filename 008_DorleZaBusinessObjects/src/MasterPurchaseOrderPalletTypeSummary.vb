@@ -672,7 +672,7 @@ Public Class MasterPurchaseOrderPalletTypeSummary
                     ' compare earlier than the server date. Otherwise every live row would be
                     ' taken as already deleted and returned here as a success. EnforceDelete
                     ' skips this check so an already soft-deleted row can still be deleted.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+                    If retStatus.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                         'already deleted
                         Return New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
                     End If

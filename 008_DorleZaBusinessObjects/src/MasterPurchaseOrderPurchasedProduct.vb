@@ -1114,7 +1114,7 @@ Case Else
 
                     ' When the stored deleted date is earlier than the server date and
                     ' EnforceDelete is off, success is returned and no delete runs.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+                    If myresult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                     If myresult.Result <> IMethodResult.MethodResultStatus.Success Then Return myresult
 

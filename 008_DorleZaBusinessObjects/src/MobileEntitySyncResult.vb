@@ -714,7 +714,7 @@ Public Class MobileEntitySyncResult
                     ' A DeletedDate earlier than the server's date counts as already deleted,
                     ' and SUCCESS is returned without deleting again, unless EnforceDelete is
                     ' set. The server date is used so the client's clock plays no part.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
+                    If oMethodResult.Result = IMethodResult.MethodResultStatus.SUCCESS AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
 
                     If Not oMethodResult.Result = IMethodResult.MethodResultStatus.SUCCESS Then Return oMethodResult
 

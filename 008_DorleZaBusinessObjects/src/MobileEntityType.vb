@@ -805,7 +805,7 @@ Public Class MobileEntityType
                     ' Rows whose DeletedDate is earlier than the server date are treated as
                     ' already deleted, and success is returned without another write unless
                     ' EnforceDelete is set.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If DeleteResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         'Nothing to delete
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     Else

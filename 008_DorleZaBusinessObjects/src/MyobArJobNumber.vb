@@ -710,7 +710,7 @@ Public Class MyobArJobNumber
                         mret = OpenRecord(value)
 
                         '' If it is a soft delete record and it has previously been soft deleted and we are not enforcing the delete (physically deleting) then just return a success result
-                        If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+                        If mret.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                         '' Need to check the return code of the OpenRecord call to ensure a success else return the failed result
                         If mret.Result <> IMethodResult.MethodResultStatus.Success Then Return mret

@@ -687,7 +687,7 @@ Public Class OfflineReceiptErrorAction : Inherits BaseBusinessClass
 					result = OpenRecord(value)
 					' A record whose DeletedDate is earlier than the server date is treated as
 					' already deleted and reported OK, unless EnforceDelete is set.
-					If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+					If result.Result = IMethodResult.MethodResultStatus.ResultOK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
 						Return New MethodResult(IMethodResult.MethodResultStatus.ResultOK)
 					End If
 

@@ -758,7 +758,7 @@ Public Class OfflineReceiptSyncError
                     rtn = OpenRecord(value)
                     ' With EnforceDelete set, this early return is skipped and the delete runs
                     ' again on a record that is already deleted.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then     ' Already Deleted
+                    If rtn.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then     ' Already Deleted
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
 

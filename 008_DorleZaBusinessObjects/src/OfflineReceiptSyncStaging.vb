@@ -644,7 +644,7 @@ Partial Public Class OfflineReceiptSyncStaging
             ' A record whose DeletedDate is earlier than the server's current date is treated as
             ' already deleted and reported as success with no further work, unless EnforceDelete
             ' is set. The server date is used, not the client clock.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(MethodResultStatus.Success)
+            If myOpenResult.Result = MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(MethodResultStatus.Success)
             If myOpenResult.Result <> MethodResultStatus.Success Then Return myOpenResult 'If this record doesn't exist on the database then flag this is the error
 
             ' ignoreWarnings is forced to True here, so the child-record warning from

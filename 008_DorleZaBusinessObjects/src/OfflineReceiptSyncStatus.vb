@@ -594,7 +594,7 @@ Public Class OfflineReceiptSyncStatus
                     ' A DeletedDate earlier than the server's current date is taken to mean
                     ' the record is already deleted. Unless EnforceDelete is set, that case
                     ' returns success without touching the database.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If res.Result = IMethodResult.MethodResultStatus.Sucessful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Dim myResult As New MethodResult(IMethodResult.MethodResultStatus.Sucessful)
                         Return myResult
                     End If

@@ -522,7 +522,7 @@ Public Class OnlineBankingCodeVariableEnum
                     ' The comparison uses the server date, not the local clock. A record whose
                     ' DeletedDate is earlier than that date is treated as already deleted and
                     ' reported as a success, unless EnforceDelete is set.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If methodResults.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     If methodResults.Result <> IMethodResult.MethodResultStatus.Success Then

@@ -896,7 +896,7 @@ Public Class OperationalCostCharacteristic
             ' A record whose DeletedDate is before the server date is reported as deleted with
             ' OK and nothing is executed. EnforceDelete bypasses this, as SaveCheckedListData
             ' does.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If mr.Result = IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.OK)
             End If
 

@@ -614,7 +614,7 @@ Public Class OperationalCostGroup
 					' A record whose DeletedDate is earlier than the server's current date
 					' counts as already deleted, and the call returns Success without deleting
 					' again. EnforceDelete overrides this.
-					If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+					If mr.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
 						Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 					End If
 					If mr.Result <> IMethodResult.MethodResultStatus.Success Then Return mr

@@ -645,7 +645,7 @@ Public Class OperationalCostObjectType
                         ' Unless EnforceDelete is set, a record whose DeletedDate is earlier
                         ' than the server date is returned as Success without any further
                         ' delete steps.
-                        If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                        If result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                             Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
                         End If
                         If result.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then

@@ -789,7 +789,7 @@ Public Class OperationalCostTemplate
             result = OpenRecord(value)
 
             'Business rule.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 'don't delete this record, actually return Successful
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If

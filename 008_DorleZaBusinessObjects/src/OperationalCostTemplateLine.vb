@@ -917,9 +917,9 @@ Public Class OperationalCostTemplateLine
             Dim mrt As IMethodResult = OpenRecord(value)
             ' A line whose DeletedDate is already earlier than the server date is reported as
             ' deleted successfully without issuing a command, unless EnforceDelete is set. Because
-            ' And is used rather than AndAlso, GetServerDate is called every time. This test runs
-            ' before the OpenRecord result is checked.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+            ' And is used rather than AndAlso, GetServerDate is called every time the open succeeded. This test runs
+            ' only after OpenRecord succeeded.
+            If mrt.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
             If mrt.Result <> IMethodResult.MethodResultStatus.Success Then Return mrt
 

@@ -346,7 +346,7 @@ Partial Public Class Order
                     ' nothing. Live records must therefore carry a DeletedDate that is not earlier
                     ' than the server date, or they can never be deleted here. The server date is
                     ' read through mDbTransaction, so the comparison uses the database clock.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     ElseIf (result.Result <> IMethodResult.MethodResultStatus.Success) Then
                         Return result

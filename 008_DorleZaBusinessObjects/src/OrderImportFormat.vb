@@ -673,7 +673,7 @@ Public Class OrderImportFormat
                     ' A record whose DeletedDate is earlier than the server's date counts as
                     ' already deleted. Unless EnforceDelete is set, it returns Success without
                     ' running the delete command, audit or broadcast.
-                    If (Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction)) And Me.EnforceDelete = False Then
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso (Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction)) And Me.EnforceDelete = False Then
                         'If we can't enforce the delete and we're trying to 
                         'delete an already deleted record then don't do anything!
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)

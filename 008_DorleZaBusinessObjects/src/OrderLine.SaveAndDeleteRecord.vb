@@ -596,7 +596,7 @@ Partial Public Class OrderLine
                 Try
                     'check the record is valid
                     Dim rVal As IMethodResult = OpenRecord(value)
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+                    If rVal.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     If rVal.Result <> IMethodResult.MethodResultStatus.Success Then

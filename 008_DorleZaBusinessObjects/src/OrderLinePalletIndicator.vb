@@ -685,7 +685,7 @@ Public Class OrderLinePalletIndicator
             ' A DeletedDate earlier than the server date counts as already deleted. Unless
             ' EnforceDelete is set, the call returns Successful without running any delete. The
             ' comparison uses the server date, not the local clock.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
+            If mr.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             If mr.Result <> IMethodResult.MethodResultStatus.Successful Then Return mr
 
             mr = Me.DeleteRecordOK(value, True)

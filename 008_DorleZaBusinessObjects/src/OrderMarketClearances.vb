@@ -613,7 +613,7 @@ Public Class OrderMarketClearances
                     ' A row whose DeletedDate is already earlier than the server date counts
                     ' as deleted, and success is returned without touching it. Setting
                     ' EnforceDelete makes the delete go ahead anyway.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If myResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
                     If myResult.Result <> IMethodResult.MethodResultStatus.Successful Then Return myResult

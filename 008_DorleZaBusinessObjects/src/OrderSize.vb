@@ -590,7 +590,7 @@ Public Class OrderSize
                         ' A record whose DeletedDate is already earlier than the server date is
                         ' reported as deleted successfully, with no further command, unless
                         ' EnforceDelete is set.
-                        If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                        If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                         End If
                         If result.Result <> IMethodResult.MethodResultStatus.Successful Then

@@ -630,7 +630,7 @@ Public Class OrderStatus
                     ' A record whose DeletedDate is already earlier than the server date counts as
                     ' deleted. A repeat delete then returns Success with no change, unless
                     ' EnforceDelete is set.
-                    If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction) _
+                    If datMethodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso (DeletedDate < mSysArgs.GetServerDate(mDbTransaction) _
                                 And Not EnforceDelete) Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If

@@ -1124,7 +1124,7 @@ WHERE OrderTemplateId = @OrderTemplateId and IsOrderedProduct = @IsOrderedProduc
                     result = OpenRecord(value)
                     ' A template whose DeletedDate is already before the server's current date is
                     ' reported as deleted without further work, unless EnforceDelete is set.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
           If result.Result <> IMethodResult.MethodResultStatus.Success Then

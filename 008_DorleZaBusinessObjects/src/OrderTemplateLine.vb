@@ -982,7 +982,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             ' If the opened record's DeletedDate is already before the server date, it is
             ' taken as deleted and Success is returned without running the delete.
             ' EnforceDelete = True bypasses this and deletes anyway.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+            If myResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
             If myResult.Result <> IMethodResult.MethodResultStatus.Success Then

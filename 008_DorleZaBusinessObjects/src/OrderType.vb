@@ -639,10 +639,10 @@ Public Class OrderType
 
         Try
             myMeth = Me.OpenRecord(value)
-            ' This check comes before the open result is tested. A record whose deleted date
+            ' This check runs only after the open succeeded. A record whose deleted date
             ' is already before the server's current date is treated as deleted and reported
             ' as success without another write, unless EnforceDelete is set.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+            If myMeth.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
 

@@ -604,7 +604,7 @@ Public Class OrderUnitType
                     ' A record whose DeletedDate is already before the server date counts as
                     ' deleted, so a repeat delete returns Good without another write unless
                     ' EnforceDelete is set.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Good AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Good)
                     End If
                     If result.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Good Then

@@ -684,7 +684,7 @@ Public Class OrderVariety
                     ' Treated as already deleted when the stored date is earlier than the server
                     ' date and EnforceDelete is off. Success is then returned without deleting
                     ' again.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+                    If result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                         'Already deleted
                         Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
                     End If

@@ -205,11 +205,9 @@ Partial Public Class OrderVersion
                     ' deleted. Success is returned without touching the database unless
                     ' EnforceDelete is set. The server date is read inside mDbTransaction, so it
                     ' comes from the same connection as the delete.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If MR.Result = MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(MethodResultStatus.Success)
                     End If
-                    ' Because the result is checked after the DeletedDate test, a record that
-                    ' reads as already deleted returns Success whatever this result was.
                     If MR.Result <> MethodResultStatus.Success Then
                         Return MR
                     End If

@@ -1626,7 +1626,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
 			Try
 				Dim Result As IMethodResult = Me.OpenRecord(value)
 
-				If DateTime.Compare(Me.DeletedDate, mSysArgs.GetServerDate(mDbTransaction)) < 0 And Me.EnforceDelete = False Then
+				If Result.Result = IMethodResult.MethodResultStatus.Successful AndAlso DateTime.Compare(Me.DeletedDate, mSysArgs.GetServerDate(mDbTransaction)) < 0 And Me.EnforceDelete = False Then
 					Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 				End If
 

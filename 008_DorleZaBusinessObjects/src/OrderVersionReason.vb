@@ -688,7 +688,7 @@ End Function
 
       ' Attempt to reopen the designated record ready for deletion...
       dmrResult = Me.OpenRecord(value)
-      If (Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction)) And (Me.EnforceDelete = False) Then
+      If dmrResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso (Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction)) And (Me.EnforceDelete = False) Then
         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
       End If
       If dmrResult.Result <> IMethodResult.MethodResultStatus.Successful Then

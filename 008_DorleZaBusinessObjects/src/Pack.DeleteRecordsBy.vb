@@ -297,7 +297,7 @@ Partial Public Class Pack
 					myMethodResult = OpenRecord(value)
 
 					' Check if record has already been deleted in database. Record is ok to delete under these circumstances.
-					If (Date.Compare(DeletedDate, mSysArgs.GetServerDate(mDbTransaction)) < 0 And Not Me.EnforceDelete) Then
+					If myMethodResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso (Date.Compare(DeletedDate, mSysArgs.GetServerDate(mDbTransaction)) < 0 And Not Me.EnforceDelete) Then
 						Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 					End If
 					' Go no further if record not successfully opened.

@@ -527,7 +527,7 @@ Partial Public Class PackJob
                     ' A DeletedDate earlier than the server's current time is treated as already
                     ' deleted, and OK is returned without deleting anything, unless EnforceDelete
                     ' is set.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If iResult.Result = IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         ' Record already deleted so no need to go any further.
                         Return New MethodResult(IMethodResult.MethodResultStatus.OK)
                     End If

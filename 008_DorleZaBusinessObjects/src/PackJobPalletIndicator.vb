@@ -905,7 +905,7 @@ Public Class PackJobPalletIndicator
                     ' A row whose DeletedDate is already earlier than the server's date counts as
                     ' deleted. Deleting it again returns Success with no further work unless
                     ' EnforceDelete is set.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If DeleteRecord.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     If DeleteRecord.Result <> IMethodResult.MethodResultStatus.Success Then Return DeleteRecord

@@ -770,14 +770,12 @@ Public Class PackJobToPrintingStationArea
                     ' already deleted and reports Complete, unless EnforceDelete is set.
                     ' Otherwise EnforceDelete is switched on, and it stays on for later calls
                     ' on this instance.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+                    If ret.Result = IMethodResult.MethodResultStatus.Complete AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
                     Else
                         Me.EnforceDelete = True
                     End If
 
-                    ' The open's result is only checked after the date test above. A failed
-                    ' open that still passes that test returns here.
                     If ret.Result <> IMethodResult.MethodResultStatus.Complete Then Return ret
                     ' Warnings are ignored here, so only errors stop the delete.
                     ret = DeleteRecordOK(value, True)

@@ -638,7 +638,7 @@ Public Class PackStatus
           result = OpenRecord(value)          'Ensures we have the latest DeletedDate value
 
           'Ignore if record has been previously deleted before the current server date
-          If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+          If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
           End If
 

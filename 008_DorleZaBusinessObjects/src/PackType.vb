@@ -965,7 +965,7 @@ Public Class PackType
             iMethodResult = Me.OpenRecord(value)
             ' A record whose DeletedDate is already before the server date is reported as deleted
             ' without further work, unless EnforceDelete is set.
-            If Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And EnforceDelete = False Then
+            If iMethodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And EnforceDelete = False Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
 

@@ -808,7 +808,7 @@ Public Class PackagingLocation
       m = OpenRecord(value)
       ' A record whose DeletedDate is earlier than the server date is reported as deleted
       ' successfully, and no further work is done, unless EnforceDelete is set.
-      If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+      If m.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
         Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.Success)
       End If
 

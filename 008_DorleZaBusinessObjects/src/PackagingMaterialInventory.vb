@@ -850,7 +850,7 @@ Public Class PackagingMaterialInventory
                     ' When DeletedDate is earlier than the server date and EnforceDelete is off,
                     ' the call ends here with Success. No checks, no child deletes and no SQL
                     ' delete are run, so deleting a record a second time has no further effect.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If iMethodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

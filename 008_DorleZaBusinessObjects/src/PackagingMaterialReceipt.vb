@@ -2248,7 +2248,7 @@ End Property
           ' Unless EnforceDelete is set, the call then returns success without touching inventory,
           ' lines or the receipt row. A live receipt holds Constants.EmptyDateValue, so it only
           ' gets past this test if that value is not earlier than the server date.
-          If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+          If mr.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
           If mr.Result <> IMethodResult.MethodResultStatus.Success Then Return mr
           mr = Me.DeleteRecordOK(value, True)
           If mr.Result <> IMethodResult.MethodResultStatus.Success Then Return mr

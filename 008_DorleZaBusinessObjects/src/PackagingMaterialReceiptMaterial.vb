@@ -963,7 +963,7 @@ Public Class PackagingMaterialReceiptMaterial
             ' Any DeletedDate earlier than the server date ends the call with Success and no
             ' change, unless EnforceDelete is set. The server date is used rather than the
             ' local clock, so the comparison matches the database's view of time.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (EnforceDelete = False) Then
+            If iMethodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (EnforceDelete = False) Then
                 Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
             End If
             If iMethodResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Return iMethodResult

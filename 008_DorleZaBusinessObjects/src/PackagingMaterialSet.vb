@@ -1329,7 +1329,7 @@ Public Class PackagingMaterialSet
                 Try
                     Dim recordResult As IMethodResult = OpenRecord(value)
 
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
+                    If recordResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     If recordResult.Result <> IMethodResult.MethodResultStatus.Successful Then
                         Return recordResult
                     End If

@@ -905,7 +905,7 @@ Public Class PackagingMaterialSetMaterial
             '
             ' Ignore deleting records whose deleted date is already in the past.
             '
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+            If methResult.Result = MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
               Return New MethodResult(MethodResultStatus.Success)
             End If
             If methResult.Result <> MethodResultStatus.Success Then Return methResult

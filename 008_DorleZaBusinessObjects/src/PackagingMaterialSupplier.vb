@@ -724,7 +724,7 @@ Public Class PackagingMaterialSupplier
                     ' A record whose DeletedDate is earlier than the server's date is taken as
                     ' already deleted. It returns success with no audit or broadcast, unless
                     ' EnforceDelete is set.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If myMethodResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         ' record has already been deleted.
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If

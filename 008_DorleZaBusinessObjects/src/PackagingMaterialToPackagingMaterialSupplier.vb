@@ -825,8 +825,8 @@ Public Class PackagingMaterialToPackagingMaterialSupplier
 
             ' A DeletedDate already before the server date counts as deleted, so without
             ' EnforceDelete the call returns Success and changes nothing. And evaluates both
-            ' sides, so the server date is always fetched.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+            ' sides, so the server date is fetched whenever the open succeeded.
+            If nResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
             ' Quit method if record failed to open.
             If nResult.Result <> IMethodResult.MethodResultStatus.Success Then Return nResult

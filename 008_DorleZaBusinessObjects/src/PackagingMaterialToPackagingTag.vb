@@ -775,7 +775,7 @@ Public Class PackagingMaterialToPackagingTag
                     ' A DeletedDate earlier than the server date counts as already deleted.
                     ' Without EnforceDelete the call then returns success without running the
                     ' delete.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+                    If res.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     If res.Result <> IMethodResult.MethodResultStatus.Success Then Return res
                     res = DeleteRecordOK(value, True)
                     If res.Result <> IMethodResult.MethodResultStatus.Success Then Return res

@@ -783,7 +783,7 @@ Public Class PackagingMaterialTransaction
         Try
           'Open record in order to check timestamp
           bResult = Me.OpenRecord(value)
-          If DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+          If bResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
             Return New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
           End If
           If bResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then

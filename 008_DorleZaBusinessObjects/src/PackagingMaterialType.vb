@@ -598,7 +598,7 @@ Public Class PackagingMaterialType : Inherits Torvovia.Core.BaseBusinessClass
             ' A record whose DeletedDate is earlier than the server date counts as already deleted
             ' and returns OK without running the delete again. EnforceDelete overrides this. The
             ' server date is used so that the client's clock has no effect.
-            If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (EnforceDelete <> True) Then
+            If result.Result = IMethodResult.MethodResultStatus.OK AndAlso (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (EnforceDelete <> True) Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.OK)
             End If
             If result.Result <> IMethodResult.MethodResultStatus.OK Then Return result

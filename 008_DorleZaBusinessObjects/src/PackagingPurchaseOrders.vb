@@ -889,7 +889,7 @@ Public Class PackagingPurchaseOrders
                     ' EnforceDelete is set. This relies on the EmptyDateValue held by active
                     ' records comparing later than the server date. GetPONumber relies on the
                     ' same thing with its DeletedDate(">") = Now filter.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+                    If rtn.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     If rtn.Result <> IMethodResult.MethodResultStatus.Success Then Return rtn
                     ' DeleteRecordOK is called with ignoreWarnings True whatever the caller
                     ' passed. Only blocking child records can stop the delete from here.

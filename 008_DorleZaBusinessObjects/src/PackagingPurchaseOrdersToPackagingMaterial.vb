@@ -879,7 +879,7 @@ Public Class PackagingPurchaseOrdersToPackagingMaterial
                     ' A record whose DeletedDate is already before the server date counts as
                     ' deleted. Unless EnforceDelete is set, the call reports Success without
                     ' writing anything.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+                    If retResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     If retResult.Result <> IMethodResult.MethodResultStatus.Success Then Return retResult
 
                     retResult = DeleteRecordOK(value, True)

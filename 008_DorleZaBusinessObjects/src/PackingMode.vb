@@ -624,7 +624,7 @@ Public Class PackingMode
             ' Without EnforceDelete, a DeletedDate earlier than the server's current date ends the
             ' call with Success and no further change. The comparison uses the server clock, not
             ' the client's.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+            If deleteResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
 

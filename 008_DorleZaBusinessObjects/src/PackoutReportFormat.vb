@@ -734,7 +734,7 @@ Public Class PackoutReportFormat
         Try
             ' Open the row to ensure we get the latest time stamp.
             Dim methodResult As IMethodResult = Me.OpenRecord(value)
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.Success)
+            If methodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.Success)
             ' Do not delete if record does not exist
             If methodResult.Result <> IMethodResult.MethodResultStatus.Success Then Return methodResult
 

@@ -1021,7 +1021,7 @@ Public Class PackoutReportText
                     ' A record whose deleted date is already before the server date is treated
                     ' as deleted, and the call returns OK without changing anything unless
                     ' EnforceDelete is set.
-                    If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (EnforceDelete = False) Then
+                    If method_result.Result = IMethodResult.MethodResultStatus.OK AndAlso (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (EnforceDelete = False) Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.OK)
                     End If
 

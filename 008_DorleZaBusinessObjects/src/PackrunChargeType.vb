@@ -1402,7 +1402,7 @@ Public Class PackrunChargeType
                 Try
                     Dim oResult As IMethodResult = OpenRecord(value)
                     'Already deleted records are skipped unless EnforceDelete is set
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If oResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

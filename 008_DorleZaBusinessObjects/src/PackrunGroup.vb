@@ -641,7 +641,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         Try
           obj = OpenRecord(value)
           'This record has already been deleted, nothing left to do.
-          If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+          If obj.Result = IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
             Return New MethodResult(IMethodResult.MethodResultStatus.OK)
           End If
           If obj.Result <> IMethodResult.MethodResultStatus.OK Then

@@ -733,7 +733,7 @@ Public Class PackrunGroupProductRate
             Case Else
                 Try
                     result = OpenRecord(value)
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     If result.Result <> IMethodResult.MethodResultStatus.Success Then

@@ -814,8 +814,8 @@ Public Class PackrunInstructions
 
                     ' The delete is skipped with Success when the loaded DeletedDate is
                     ' earlier than the server date and EnforceDelete is off. This comparison
-                    ' happens before the OpenRecord result is checked.
-                    If Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
+                    ' happens only after OpenRecord succeeded.
+                    If retMethodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

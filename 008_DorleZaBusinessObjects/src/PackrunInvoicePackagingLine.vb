@@ -941,7 +941,7 @@ Public Class PackrunInvoicePackagingLine
 					myResults = OpenRecord(value)
 
 					' If the 'NO Delete task' has already been run, stop (do not attempt to run twice)
-					If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+					If myResults.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 					If myResults.Result <> IMethodResult.MethodResultStatus.Success Then Return myResults
 
 					' DeleteRecordOK is passed True here, so only errors it returns stop the

@@ -994,7 +994,7 @@ Partial Public Class PackrunInvoiceThroughputLine
 
             ' A record whose DeletedDate is already before the server date is taken as
             ' deleted, and success is returned with nothing done unless EnforceDelete is set.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If rtn.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
 

@@ -620,7 +620,7 @@ Imports System.ComponentModel.DataAnnotations
                     ' A DeletedDate earlier than the server date means the record is already
                     ' deleted. Unless EnforceDelete is set, Success is returned without
                     ' deleting again.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+                    If myResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     If myResult.Result <> IMethodResult.MethodResultStatus.Success Then Return myResult
                     ' True is passed here whatever ignoreWarnings is, so warnings from
                     ' DeleteRecordOK do not stop this delete.

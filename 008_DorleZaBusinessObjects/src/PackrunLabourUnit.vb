@@ -1029,7 +1029,7 @@ Public Class PackrunLabourUnit
                 Try
                     ' Open the record first (so that the record object is updated)
                     myResult = OpenRecord(value)
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If myResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         ' Don't delete this object or any children because this is nolonger required too.
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If

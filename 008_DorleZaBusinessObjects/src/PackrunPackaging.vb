@@ -740,7 +740,7 @@ Public Class PackrunPackaging
                     ' deleted. In that case the call returns success without touching the row,
                     ' unless EnforceDelete is set. GetServerDate keeps the comparison on the
                     ' database clock rather than this machine's.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If myMethodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

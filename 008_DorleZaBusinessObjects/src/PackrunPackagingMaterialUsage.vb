@@ -668,7 +668,7 @@ Public Class PackrunPackagingMaterialUsage
           ' If the stored DeletedDate is earlier than the server date, the call returns success
           ' without running the delete command, unless EnforceDelete is set. The comparison uses
           ' the server's clock, not this machine's.
-          If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+          If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
           End If
           If result.Result <> IMethodResult.MethodResultStatus.Success Then

@@ -665,7 +665,7 @@ Public Class PackrunPaymentType
 
 					'If we are enforcing then we do not worry whether or not a date has previously been actioned for deleting this 
 					'record.
-					If DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+					If returnResults.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
 						Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 					End If
 

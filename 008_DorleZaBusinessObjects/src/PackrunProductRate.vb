@@ -881,7 +881,7 @@ Public Class PackrunProductRate
             ' A DeletedDate earlier than the server's current date is taken to mean the record is
             ' already deleted. In that case Success is returned with no changes, unless
             ' EnforceDelete is set.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If myResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 ' The record has already been deleted
                 '
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)

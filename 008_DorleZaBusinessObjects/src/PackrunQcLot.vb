@@ -844,7 +844,7 @@ Public Class PackrunQcLot
                     ' With no EnforceDelete, a record whose DeletedDate is already before the
                     ' server date counts as deleted. Success is returned without any further
                     ' checks or writes.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If _result.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
 

@@ -685,7 +685,7 @@ Public Class PackrunScaleRecord
             Try
                 'First load the record into the object. Must be done even if the object is already loaded to obtain the timestamp.
                 Dim methodResult As IMethodResult = OpenRecord(value)
-                If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+                If methodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 If methodResult.Result = IMethodResult.MethodResultStatus.Success Then
                     ' Children are deleted first, then this row, then the audit and broadcast run.
                     ' A failure at any step returns that step's result and skips the rest.

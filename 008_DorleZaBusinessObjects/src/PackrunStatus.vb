@@ -621,7 +621,7 @@ Public Overrides Property ConcurTimeStamp() As Byte()
                     ' A record whose DeletedDate is already before the server date is treated as
                     ' deleted, and the call returns Success without further checks unless
                     ' EnforceDelete is set.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.Success)
+                    If myMethodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.Success)
                     If myMethodResult.Result <> IMethodResult.MethodResultStatus.Success Then Return myMethodResult
                     ' Delete checks
                     myMethodResult = Me.DeleteRecordOK(value, True)

@@ -998,7 +998,7 @@ Public Class PackrunSummary
                     ' clock.
                     result = OpenRecord(value)
                     ' Skip deleting the Packrun Summary when its deleted date has already passed, unless the delete is enforced.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(MethodResultStatus.ok)
+                    If result.Result = MethodResultStatus.ok AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(MethodResultStatus.ok)
 
                     ' The steps run in order: delete rules, then children, then the row
                     ' itself. Each step returns early on failure, so nothing after it runs.

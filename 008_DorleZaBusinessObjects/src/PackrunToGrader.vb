@@ -820,8 +820,8 @@ Public Class PackrunToGrader
             myResult = OpenRecord(value)
             ' A record whose DeletedDate is earlier than the server's current date is treated as
             ' already deleted. Success is returned without touching the database unless
-            ' EnforceDelete is set. This test runs before the OpenRecord result is checked.
-            If (DeletedDate < (mSysArgs.GetServerDate(mDbTransaction))) And (EnforceDelete = False) Then
+            ' EnforceDelete is set. This test runs only after the open succeeded.
+            If myResult.Result = IMethodResult.MethodResultStatus.Success AndAlso (DeletedDate < (mSysArgs.GetServerDate(mDbTransaction))) And (EnforceDelete = False) Then
                 myResult = New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Return myResult
             End If

@@ -575,7 +575,7 @@ Imports System.Runtime.Serialization
         Try
             iStatus = OpenRecord(value)
             '1555 - don't allow delete if already soft deleted, after the end of the running window
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+            If iStatus.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
 

@@ -801,9 +801,9 @@ Imports System.ComponentModel.DataAnnotations
 
                         ' A record whose DeletedDate is earlier than the server's current date is
                         ' treated as already deleted. Success is returned with nothing changed,
-                        ' unless EnforceDelete is set. This test runs before the result of
-                        ' OpenRecord is checked.
-                        If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                        ' unless EnforceDelete is set. This test runs only after
+                        ' OpenRecord succeeded.
+                        If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                         End If
 

@@ -711,7 +711,7 @@ Public Class PackrunType
                     ' The comparison uses the server's clock, not the local one. A record whose
                     ' DeletedDate is already earlier than the server time is returned as success
                     ' without running the delete, unless EnforceDelete is set.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If myResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

@@ -724,7 +724,7 @@ Public Class PackrunTypeProduct
             ' A record whose DeletedDate is earlier than the server date counts as already
             ' deleted and returns Success with nothing changed. EnforceDelete forces the
             ' delete to go ahead. "And" evaluates both sides.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If methodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
             If methodResult.Result <> IMethodResult.MethodResultStatus.Success Then

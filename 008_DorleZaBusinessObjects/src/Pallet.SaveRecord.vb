@@ -506,7 +506,7 @@ Partial Public Class Pallet
                     ' A record whose deleted date is already before the server date is treated as
                     ' deleted and reported as success without touching the database. EnforceDelete
                     ' forces the delete through anyway.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+                    If methodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

@@ -1510,7 +1510,7 @@ Public Class PalletCardFormat
 
                     myRes = OpenRecord(value)
                     'do not try to delete if already deleted or On Hold
-                    If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
+                    If myRes.Result = IMethodResult.MethodResultStatus.Success AndAlso (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     If myRes.Result <> IMethodResult.MethodResultStatus.Success Then

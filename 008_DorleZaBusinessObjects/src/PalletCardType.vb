@@ -606,7 +606,7 @@ Public Class PalletCardType
                     ' A record whose DeletedDate is earlier than the server date is treated as
                     ' already deleted and reported as success. EnforceDelete forces the delete to
                     ' run anyway.
-                    If Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
+                    If mr.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
                         Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful)
                     End If
 

@@ -769,10 +769,10 @@ Public Class PalletIndicator
 
                     Dim result As IMethodResult
                     result = OpenRecord(value)
-                    ' This runs before the open result is checked. A DeletedDate earlier than
+                    ' This runs only after the open succeeded. A DeletedDate earlier than
                     ' the server date is taken to mean the row is already deleted, and without
                     ' EnforceDelete that returns Successful with no change.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If result.Result = MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(MethodResultStatus.Successful)
                     End If
                     If result.Result <> MethodResultStatus.Successful Then

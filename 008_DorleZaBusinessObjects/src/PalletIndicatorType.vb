@@ -1362,7 +1362,7 @@ Public Class PalletIndicatorType
                     ' deleted. That case returns Success without writing again, unless
                     ' EnforceDelete is set. The check relies on the record loaded by OpenRecord
                     ' just above.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+                    If m.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     If m.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return m
                     End If

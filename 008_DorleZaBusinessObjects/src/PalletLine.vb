@@ -1328,12 +1328,11 @@ Imports DorleZa.Interfaces
                     ' If the opened line's deleted date is already before the server date, it is
                     ' treated as deleted and success is returned with no further work.
                     ' EnforceDelete skips this shortcut.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
                     End If
 
 
-                    ' The open result is checked only after the deleted-date test above.
                     If result.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Return result
 
 

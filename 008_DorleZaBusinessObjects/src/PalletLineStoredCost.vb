@@ -881,7 +881,7 @@ Partial Public Class PalletLineStoredCost
                     ' A DeletedDate earlier than the server date means the record is already
                     ' soft-deleted. Unless EnforceDelete is set, the call reports success
                     ' without touching it again.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If oMResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     If oMResult.Result <> IMethodResult.MethodResultStatus.Success Then Return oMResult

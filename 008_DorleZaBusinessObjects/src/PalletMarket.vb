@@ -573,10 +573,10 @@ Public Class PalletMarket
         End Select
         Try
             bRes = OpenRecord(value)
-            ' This check runs before the open result is tested. A row whose DeletedDate is earlier
+            ' This check runs only after the open succeeded. A row whose DeletedDate is earlier
             ' than the server date is reported as deleted successfully without a delete command,
             ' unless EnforceDelete is set.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (EnforceDelete = False) Then
+            If bRes.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (EnforceDelete = False) Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If
             If bRes.Result <> IMethodResult.MethodResultStatus.Successful Then

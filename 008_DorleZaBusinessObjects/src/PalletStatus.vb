@@ -828,7 +828,7 @@ Partial Public Class PalletStatus
             Dim result As IMethodResult = OpenRecord(value)
 
             ' Ignore if the record had been deleted.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If result.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
 

@@ -632,7 +632,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                     ' A record whose DeletedDate is already earlier than the server date counts as
                     ' deleted and is reported as Success, unless EnforceDelete is set. The server
                     ' date is used so the client clock plays no part.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     If result.Result <> IMethodResult.MethodResultStatus.Success Then

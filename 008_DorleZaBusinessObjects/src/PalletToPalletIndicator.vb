@@ -686,8 +686,8 @@ Imports System.Text
 
             ' A DeletedDate earlier than the server date counts as already deleted. The method
             ' then returns Success without deleting or auditing again, unless EnforceDelete is
-            ' set. This test reads DeletedDate from whatever OpenRecord left loaded.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+            ' set. This test runs only after the open succeeded.
+            If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                 ' > Record already deleted - don't try to delete it again
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If

@@ -761,7 +761,7 @@ Public Class PalletTreatment
                     ' A record whose DeletedDate is already earlier than the server's current date
                     ' counts as deleted. Success is returned with no further work unless
                     ' EnforceDelete is set.
-                    If Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
+                    If delRes.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

@@ -629,7 +629,7 @@ Imports DorleZa.Models
                ' Uses the server clock rather than the client's. A record whose deleted date is
                ' already earlier than the server's current time reports success unchanged,
                ' unless EnforceDelete is set.
-               If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And EnforceDelete = False Then
+               If result.Result = IMethodResult.MethodResultStatus.Success AndAlso (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And EnforceDelete = False Then
                   Return New MethodResult(IMethodResult.MethodResultStatus.Success)   '    already marked as deleted
                End If
                If result.Result <> IMethodResult.MethodResultStatus.Success Then        ' test this afterwards as it may throw an error if already marked as deleted

@@ -1623,7 +1623,7 @@ End Function
                     objMethodResult = Me.OpenRecord(value)
 
                     'Logically delete records prior to the current date.
-                    If Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
+                    If objMethodResult.Result = MethodResultStatus.Successful AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
                         ' The open has already loaded the record into Me. A DeletedDate earlier
                         ' than the server date means it is already logically deleted, so success
                         ' is returned with nothing changed unless EnforceDelete is set.

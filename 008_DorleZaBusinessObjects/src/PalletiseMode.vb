@@ -927,7 +927,7 @@ Public Class PalletiseMode
                         result = OpenRecord(value)
 
                         '-- If deletedDate set (and EnforceDelete false) then record has already been deleted.
-                        If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                        If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                         End If
 

@@ -755,7 +755,7 @@ Public Class PaymentAccountOperationalCost
 
                     rslt = Me.OpenRecord(value)
                     'check if record has already been deleted
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If rslt.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

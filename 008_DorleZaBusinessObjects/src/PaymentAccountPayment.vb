@@ -1091,7 +1091,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
                 ' A DeletedDate already in the past by the server's clock means the record was
                 ' deleted before. Unless EnforceDelete is set, the call returns OK without
                 ' touching anything, so a repeated delete has no further effect.
-                If Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
+                If rtnResult.Result = IMethodResult.MethodResultStatus.OK AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
                     'Me record has already Been deleted
                     Return New MethodResult(IMethodResult.MethodResultStatus.OK)
                 End If

@@ -869,7 +869,7 @@ Public Class PaymentAccountPaymentLine
                     ' A DeletedDate earlier than the server date counts as already deleted. The
                     ' call then returns Success without running a delete command, unless
                     ' EnforceDelete is set.
-                    If Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+                    If mr.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     If mr.Result <> IMethodResult.MethodResultStatus.Success Then Return mr
                     mr = Me.DeleteRecordOK(value, True)
                     If mr.Result <> IMethodResult.MethodResultStatus.Success Then Return mr

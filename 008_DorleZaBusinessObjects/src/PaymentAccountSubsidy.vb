@@ -930,7 +930,7 @@ Public Class PaymentAccountSubsidy
 					' already deleted. It returns Success without deleting again unless
 					' EnforceDelete is set, so deleting the same record twice does nothing the
 					' second time.
-					If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+					If objMethodRes.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
 						Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 					End If
 					If objMethodRes.Result <> IMethodResult.MethodResultStatus.Success Then

@@ -733,7 +733,7 @@ Public Class PaymentGroup
                     objResult = OpenRecord(value)
 
                     'Delete request actually changes DeletedDate on record to force record to save history
-                    If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
+                    If objResult.Result = IMethodResult.MethodResultStatus.Success AndAlso (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     If objResult.Result <> IMethodResult.MethodResultStatus.Success Then Return objResult

@@ -1074,7 +1074,7 @@ Public Property PaymentAdviceEmailed As Boolean
 			Dim result As IMethodResult = Me.OpenRecord(value)
 			' A DeletedDate earlier than the server date is treated as already deleted, and
 			' the call passes without touching the database, unless EnforceDelete is set.
-			If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
+			If result.Result = IMethodResult.MethodResultStatus.Pass AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
                If result.Result <> IMethodResult.MethodResultStatus.Pass Then Return result
 			'Performs DeleteOK to confirm there are no reasons why this record cannot be deleted.
 

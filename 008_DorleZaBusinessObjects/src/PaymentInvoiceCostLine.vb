@@ -1362,7 +1362,7 @@ Partial Public Class PaymentInvoiceCostLine
                     ' is off, Success is returned without running the delete. This comparison uses
                     ' the database server's clock read inside the same transaction, not the client
                     ' clock.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

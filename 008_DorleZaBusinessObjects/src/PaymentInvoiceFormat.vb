@@ -640,7 +640,7 @@ Public Class PaymentInvoiceFormat
 
                     'Do we have a deleted record???
                     '  ... but is the request to properly delete it???
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If rc.Result = MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(MethodResultStatus.Success)
                     End If
 

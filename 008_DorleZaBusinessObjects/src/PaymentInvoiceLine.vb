@@ -1586,7 +1586,7 @@ Public Class PaymentInvoiceLine
                         ' lines carry Constants.EmptyDateValue, so they reach the delete only when
                         ' that value is not earlier than the server date. EnforceDelete skips this
                         ' shortcut.
-                        If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                        If methodResult.Result = MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                             'Record has already been deleted
                             Return New MethodResult(MethodResultStatus.Success)
                         End If

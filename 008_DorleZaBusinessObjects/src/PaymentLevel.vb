@@ -780,7 +780,7 @@ Required(ErrorMessage:="Code is required")> Public Property PaymentLevelCode As 
                     ' A DeletedDate earlier than the server's date is treated as already
                     ' deleted. Without EnforceDelete the call reports success and does nothing
                     ' more.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If rc.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
                     If rc.Result <> IMethodResult.MethodResultStatus.Successful Then

@@ -1006,7 +1006,7 @@ Public Class PaymentMethod
                     Dim methodResult As IMethodResult = OpenRecord(value)
                     ' When DeletedDate is already earlier than the server's date and EnforceDelete
                     ' is off, success is returned and nothing is written or audited.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If methodResult.Result = MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(MethodResultStatus.Successful)
                     End If
                     ' DeleteRecordOK is then called with ignoreWarnings True, so only errors such

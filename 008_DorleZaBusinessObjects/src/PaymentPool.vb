@@ -1381,7 +1381,7 @@ Public Class PaymentPool
           ' than the server date returns Success with nothing done, unless EnforceDelete is set.
           mr = Me.OpenRecord(value)
           ' Not a warning message as enforce delete may be requiered.
-          If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (Not EnforceDelete) Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+          If mr.Result = IMethodResult.MethodResultStatus.Success AndAlso (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (Not EnforceDelete) Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
           If (Not (mr.Result = IMethodResult.MethodResultStatus.Success)) Then Return mr
           ' ignoreWarnings is forced to True here, so only the blocking errors from DeleteRecordOK
           ' can stop the delete at this step.

@@ -646,7 +646,7 @@ Imports DorleZa.Interfaces
                res = OpenRecord(value)
 
                ' See if this record is already flagged for deletion
-               If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+               If res.Result = IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                    Return New MethodResult(IMethodResult.MethodResultStatus.OK)
                End If
 

@@ -887,7 +887,7 @@ Imports Torvovia.Interfaces
 					result = OpenRecord(value)
 					' A record whose DeletedDate is already earlier than the server date returns
 					' OK without writing, unless EnforceDelete is set.
-					If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.OK) 'Record is Already Deleted
+					If result.Result = IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.OK) 'Record is Already Deleted
 					If result.Result <> IMethodResult.MethodResultStatus.OK Then Return result
 
 					' ignoreWarnings is forced to True for this check, whatever the caller passed.

@@ -558,7 +558,7 @@ Public Class PaymentPoolCostMode
             Dim deleteResult As IMethodResult = OpenRecord(value)
 
             'Check if trying to delete an already deleted record. User can only delete/modify deleted record if the record has been re-activated 
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+            If deleteResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
             If (deleteResult.Result <> IMethodResult.MethodResultStatus.Success) Then Return deleteResult
 

@@ -639,7 +639,7 @@ Public Class PaymentPoolCustomer
 					'in the issue of a foreign key when the client wants to remove parent and all children.
 					Dim objectResult As IMethodResult = Me.OpenRecord(value)
 					' is record already marked as deleted?
-					If DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then
+					If objectResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then
 						' A row whose DeletedDate is earlier than the server date is already
 						' marked deleted. Success is returned without touching it unless
 						' EnforceDelete is set.

@@ -585,7 +585,7 @@ Public Class PaymentPoolGrade
             ' A deleted date earlier than the server's current time means the record is
             ' already soft-deleted. That counts as success unless EnforceDelete asks for the
             ' row to be removed anyway. The server clock is used rather than this machine's.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+            If mr.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                 'Record has already been deleted!...
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If

@@ -673,8 +673,8 @@ Public Class PaymentPoolGrowingRegion
 					result = OpenRecord(value)
 					' If the stored DeletedDate is earlier than the server date and
 					' EnforceDelete is off, nothing is deleted and Pass is returned. This test
-					' runs before the open result is checked.
-					If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+					' runs only after the open succeeded.
+					If result.Result = IMethodResult.MethodResultStatus.Pass AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
 						Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
 					End If
 

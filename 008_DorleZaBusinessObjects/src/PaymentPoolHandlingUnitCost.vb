@@ -945,7 +945,7 @@ Public Class PaymentPoolHandlingUnitCost
             ' The server date is compared, not the local clock. A DeletedDate earlier than the
             ' server's current date counts as already deleted and returns Success without running
             ' the delete, unless EnforceDelete is set.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
               'Already deleted.
               Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If

@@ -783,8 +783,8 @@ Public Class PaymentPoolOperationalCost
 
             ' A DeletedDate earlier than the server's current date counts as already deleted.
             ' Unless EnforceDelete is set, the call returns Successful without touching the row.
-            ' This check runs before the result of OpenRecord is examined.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+            ' This check runs only after OpenRecord succeeded.
+            If datMethodResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If
 

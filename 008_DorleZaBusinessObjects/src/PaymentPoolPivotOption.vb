@@ -561,7 +561,7 @@ Public Class PaymentPoolPivotOption
               ' The record was opened into this object above, and its DeletedDate is compared with
               ' the server date, not the local clock. When the stored date is earlier and
               ' EnforceDelete is off, success is returned without running the delete command.
-              If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+              If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
                     If result.Result <> IMethodResult.MethodResultStatus.Successful Then

@@ -857,7 +857,7 @@ Public Class PaymentPoolSupplier
             Try
                 returnValue = OpenRecord([value])
                 'Cannot delete 'PaymentPoolSupplier' records not due for deletion.
-                If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+                If returnValue.Result = IMethodResult.MethodResultStatus.Success AndAlso (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 If returnValue.Result <> IMethodResult.MethodResultStatus.Success Then Return returnValue
 
                 ' Each step returns at its first non-Success result, so later steps never run

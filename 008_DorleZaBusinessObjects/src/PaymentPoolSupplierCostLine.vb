@@ -1091,10 +1091,10 @@ Public Class PaymentPoolSupplierCostLine
                     result = OpenRecord(value)
                     ' A DeletedDate earlier than the server date counts as already deleted.
                     ' The call then returns Success without running a delete, unless
-                    ' EnforceDelete is set. And does not short-circuit, so GetServerDate is
-                    ' queried even when EnforceDelete is True. The server clock is read
+                    ' EnforceDelete is set. And does not short-circuit, so once the open succeeded GetServerDate
+                    ' is queried even when EnforceDelete is True. The server clock is read
                     ' through mDbTransaction, not the client clock.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
 
                     'Perform any delete checks

@@ -1171,7 +1171,7 @@ Public Class PaymentPoolSupplierPaymentLine
                         ' deleted and is reported as success without changes, unless
                         ' EnforceDelete is set. The server date is used so that client clock
                         ' differences do not matter.
-                        If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                        If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                         End If
                         If result.Result <> IMethodResult.MethodResultStatus.Success Then

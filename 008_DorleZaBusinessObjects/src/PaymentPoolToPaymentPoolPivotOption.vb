@@ -642,7 +642,7 @@ Public Class PaymentPoolToPaymentPoolPivotOption
           ' set. Live records hold EmptyDateValue, so they pass only if that marker is not earlier
           ' than the server date. Because And is used, the server date is fetched even when
           ' EnforceDelete is True.
-          If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then 'only prevent delete if not enforcing deletion of deleted rec due to ConcurrentTimeStamp checks, as record will already have been deleted
+          If oRes.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then 'only prevent delete if not enforcing deletion of deleted rec due to ConcurrentTimeStamp checks, as record will already have been deleted
             Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
           End If
           If oRes.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Return (oRes)

@@ -958,7 +958,7 @@ Public Property PaymentRunNumber() As String
                ' A record whose DeletedDate is already earlier than the server date is treated as
                ' deleted, and success is returned without further work unless EnforceDelete is
                ' set.
-               If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+               If myMethodResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                    Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                End If
                If myMethodResult.Result <> IMethodResult.MethodResultStatus.Successful Then

@@ -903,7 +903,7 @@ Public Class PaymentRunInternalSales
                     Dim Result As IMethodResult = OpenRecord(value)
                     ' A record whose DeletedDate is already before the server's date counts as
                     ' deleted. Without EnforceDelete it is left alone and success is returned.
-                    If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (EnforceDelete = False) Then
+                    If Result.Result = IMethodResult.MethodResultStatus.Successful AndAlso (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (EnforceDelete = False) Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
 

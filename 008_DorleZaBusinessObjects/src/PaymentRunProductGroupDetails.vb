@@ -756,7 +756,7 @@ Public Class PaymentRunProductGroupDetails
                         ' A record whose DeletedDate is already before the server date counts as
                         ' deleted. Unless EnforceDelete is set, the call reports Success without
                         ' touching the database again.
-                        If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                        If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                         End If
                         If result.Result <> IMethodResult.MethodResultStatus.Success Then

@@ -669,7 +669,7 @@ Public Class PaymentRunStatus
             Dim deleteResult As IMethodResult = OpenRecord(value)
 
             'If EnforceDelete = False, return a pass if the record has already been deleted
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If deleteResult.Result = IMethodResult.MethodResultStatus.Pass AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
             End If
 

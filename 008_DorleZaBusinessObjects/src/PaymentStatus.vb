@@ -1097,7 +1097,7 @@ Public Overrides Property ConcurTimeStamp() As Byte()
           ' and the audit use.
           rtn = Me.OpenRecord(value)
           ' if the current record has already been deleted exit here
-          If Me.DeletedDate < MyBase.mSysArgs.GetServerDate(mDbTransaction) And Not MyBase.EnforceDelete Then
+          If rtn.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < MyBase.mSysArgs.GetServerDate(mDbTransaction) And Not MyBase.EnforceDelete Then
             ' This returns success without running any delete step when DeletedDate is earlier
             ' than the server date and EnforceDelete is off.
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)

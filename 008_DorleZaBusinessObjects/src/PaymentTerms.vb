@@ -960,7 +960,7 @@ RadPropertyKey(TABLE_NAME,
                     Result = OpenRecord(value)
                     ' A record that is already deleted needs no further action
                     ' unless the delete is enforced
-                    If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (Not EnforceDelete) Then
+                    If Result.Result = IMethodResult.MethodResultStatus.Successful AndAlso (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (Not EnforceDelete) Then
                         ' Nothing to delete
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If

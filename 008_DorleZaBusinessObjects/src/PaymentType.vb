@@ -669,7 +669,7 @@ Public Class PaymentType
                     ' value not being earlier than the server date. An older DeletedDate means the
                     ' record is already deleted, and the call returns success without doing
                     ' anything unless EnforceDelete is set.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)  'already deleted
                     End If
 

@@ -725,7 +725,7 @@ Public Class PayrollExportFormat
 
                     ' A DeletedDate earlier than the server date counts as already deleted and
                     ' returns Successful without deleting, unless EnforceDelete is set.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         ' record is already deleted - no action needed
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If

@@ -636,7 +636,7 @@ Public Class PayrollSeason
           methResult = OpenRecord(value)
           ' A record whose DeletedDate is earlier than the server date counts as already deleted
           ' and is reported as Success without further work, unless EnforceDelete is set.
-          If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+          If methResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
           End If
           If methResult.Result <> IMethodResult.MethodResultStatus.Success Then Return methResult

@@ -916,7 +916,7 @@ Public Class PendingPurchaseOrderLines  ' zalberex(1105)
                     ' Check for When DeletedDate is between ReActivationDate:=DeletedDate - 1 and GetServerDate
                     ' - likely to have been reActivated between now and this Method Started to execute
                     ' Trap Vast Majority of cases.
-                    If Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Me.EnforceDelete = False Then
+                    If result.Result = MethodResultStatus.Success AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Me.EnforceDelete = False Then
                         ' Returning Success here leaves the row in place. Only EnforceDelete =
                         ' True carries a delete past this test.
                         Return New MethodResult(MethodResultStatus.Success)

@@ -646,8 +646,8 @@ Public Class PickGang
           rsltx = OpenRecord(value)
           ' When the stored DeletedDate is already earlier than the server date and
           ' EnforceDelete is off, the call returns Success without running the delete. This test
-          ' runs before the OpenRecord result at 573 is checked.
-          If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+          ' runs only after the OpenRecord call above succeeded.
+          If rsltx.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
           End If
           If rsltx.Result <> IMethodResult.MethodResultStatus.Success Then

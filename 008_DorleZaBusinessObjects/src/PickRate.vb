@@ -637,7 +637,7 @@ Public Class PickRate
       ' The record is opened first so the deleted-date test and the audit below see its stored
       ' values.
       result = Me.OpenRecord(value)
-      If Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+      If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
       End If
       If result.Result <> IMethodResult.MethodResultStatus.Successful Then Return result

@@ -587,7 +587,7 @@ Public Class PickType
             ' The check uses the server date, not the local clock. A record already deleted
             ' before now is reported as deleted successfully, with no further audit or
             ' broadcast, unless EnforceDelete is set.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If
 

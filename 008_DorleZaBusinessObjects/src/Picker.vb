@@ -847,7 +847,7 @@ Public Class Picker
                     ' A record whose DeletedDate is already earlier than the server date counts as
                     ' deleted, and the call returns success without deleting again. EnforceDelete
                     ' bypasses this so the delete goes ahead.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If oResult.Result = MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(MethodResultStatus.Successful)
                     End If
 

@@ -702,7 +702,7 @@ Public Class PickerGroup
             ' Unless EnforceDelete is set, the call succeeds without touching the row, so deleting
             ' twice does no harm.
             result = OpenRecord(value) ' Opens record and sets internal mId and mDataRow to requested records data.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
+            If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             If result.Result <> IMethodResult.MethodResultStatus.Successful Then Return result
 
             ' Check db contraints, delete operation warnings etc.  Prompts the user to delete children etc.

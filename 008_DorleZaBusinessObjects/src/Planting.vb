@@ -1523,7 +1523,7 @@ Imports DorleZa.Utils
             ' When the stored DeletedDate is before the server date and EnforceDelete is off, the
             ' record counts as already deleted. The method returns success without checking
             ' children or running the delete, so a repeated call changes nothing.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+            If eResults.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
 

@@ -998,7 +998,7 @@ Public Class PlantingMarket
 
           ' A DeletedDate earlier than the server's current time is taken as an existing delete.
           ' Unless EnforceDelete is set, the call then reports Success without writing anything.
-          If DeletedDate < millenium And EnforceDelete = False Then
+          If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < millenium And EnforceDelete = False Then
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
           End If
 

@@ -769,7 +769,7 @@ Public Class PlantingStatus
             ' The comparison uses the server's date, not the local clock. A record counted as
             ' already deleted is reported as a success with nothing changed, unless
             ' EnforceDelete is set.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If methodResult.Result = MethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 ' Cannot Delete An Already Deleted Item
                 Return New MethodResult(MethodResult.MethodResultStatus.Successful)
             Else

@@ -785,7 +785,7 @@ Public Overrides Property ConcurTimeStamp As Byte()
 					'--------------------------------------------------------------------
 					' If the system is set to use an end date for deletion, then this record will only be deleted if its Delete Date has expired
 					' --------------------------------------------------------------------
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

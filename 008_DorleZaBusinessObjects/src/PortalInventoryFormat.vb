@@ -687,8 +687,8 @@ Public Class PortalInventoryFormat
             Dim result As IMethodResult = OpenRecord(value)
             ' If the loaded record's DeletedDate is already before the server date, it is reported
             ' as deleted without a database change, unless EnforceDelete is set. This test runs
-            ' before the OpenRecord result is checked.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            ' only after OpenRecord succeeded.
+            If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If
             If result.Result <> IMethodResult.MethodResultStatus.Successful Then Return result

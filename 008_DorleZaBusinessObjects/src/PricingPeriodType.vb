@@ -685,7 +685,7 @@ Public Class PricingPeriodType
             ' A record whose deleted date already lies before the server's date counts as
             ' deleted. It returns success without any further action unless EnforceDelete is
             ' set.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+            If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
 

@@ -853,7 +853,7 @@ Public Class Printer
             ' Unless EnforceDelete is set, the call returns Success and touches nothing, so
             ' deleting twice has no further effect. The comparison uses the server clock, not the
             ' local one.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
             If result.Result <> IMethodResult.MethodResultStatus.Success Then

@@ -812,7 +812,7 @@ Public Class PrinterPalletCardFormatMap
             ' A record whose DeletedDate is earlier than the server date counts as already
             ' deleted. It returns Complete with nothing changed, unless EnforceDelete is set. The
             ' comparison uses the server's date, not the client clock.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+            If response.Result = IMethodResult.MethodResultStatus.Complete AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
             End If
 

@@ -959,7 +959,7 @@ Public Class PrinterType
 					'or mark it as deleted
 					result = Me.OpenRecord(value)
 
-					If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete) Then
+					If result.Result = MethodResultStatus.Successful AndAlso (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete) Then
 						'we are not enforcing the delete and the record has
 						'already been marked for deletion therefore do nothing
 						Return New MethodResult(MethodResultStatus.Successful)

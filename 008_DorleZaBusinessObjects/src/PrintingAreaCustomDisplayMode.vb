@@ -668,7 +668,7 @@ Public Class PrintingAreaCustomDisplayMode
                     ' The date is the server's, not the local clock. A DeletedDate earlier
                     ' than it counts as already deleted, and without EnforceDelete the call
                     ' returns Succeed with nothing changed.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (Not Me.EnforceDelete) Then
+                    If r.Result = IMethodResult.MethodResultStatus.Succeed AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (Not Me.EnforceDelete) Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Succeed) ' already deleted and not enforced
                     End If
                     If (r.Result <> IMethodResult.MethodResultStatus.Succeed) Then

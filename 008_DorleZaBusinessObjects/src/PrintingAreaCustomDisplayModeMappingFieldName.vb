@@ -537,7 +537,7 @@ Imports System.Text
                     Dim deleteDbResult = OpenRecord(value)
                     ' Unless EnforceDelete is set, a record whose DeletedDate is before the server
                     ' date counts as already deleted and is left alone.
-                    If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (Not (Me.EnforceDelete)) Then
+                    If deleteDbResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (Not (Me.EnforceDelete)) Then
                         Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.Successful) 'Already deleted.
                     End If
 

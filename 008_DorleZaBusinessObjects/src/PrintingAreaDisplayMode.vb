@@ -634,7 +634,7 @@ Public Class PrintingAreaDisplayMode
                     ' deleted, and success is returned without writing unless EnforceDelete is
                     ' set. Active rows pass this test only while EmptyDateValue compares later
                     ' than the server date.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If res.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     Else
                         If res.Result <> IMethodResult.MethodResultStatus.Successful Then

@@ -991,7 +991,7 @@ Public Class PrintingAreaTileSize
       ' A record whose DeletedDate is before the server's current date is treated as already
       ' deleted and reports success without running any delete. Setting EnforceDelete overrides
       ' this.
-      If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+      If dbResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
 
         ' Soft delete, i.e record already presenting as deleted and EnforceDelete = False, or client.  Exit nicely.
         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)

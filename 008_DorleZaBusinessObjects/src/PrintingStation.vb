@@ -688,7 +688,7 @@ Public Class PrintingStation
       methodResult = Me.OpenRecord(value)
       ' A record whose DeletedDate is already before the server date counts as deleted. It returns
       ' OK without doing anything unless EnforceDelete is set, so deleting twice is harmless.
-      If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+      If methodResult.Result = IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
         Return New MethodResult(IMethodResult.MethodResultStatus.OK)
       End If
       If methodResult.Result <> IMethodResult.MethodResultStatus.OK Then

@@ -1047,7 +1047,7 @@ Public Class PrintingStationArea
             ' An area whose deleted date is already earlier than the server date counts as
             ' deleted. Unless EnforceDelete is set, a repeat delete therefore returns success
             ' without touching children, audit or broadcast.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+            If opResult.Result = MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                 Return New MethodResult(MethodResultStatus.Successful)
             End If
 

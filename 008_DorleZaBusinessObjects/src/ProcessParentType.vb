@@ -586,7 +586,7 @@ Public Class ProcessParentType
             ' The DeletedDate from OpenRecord is compared with the server date. When it is
             ' earlier and EnforceDelete is off, the call returns Successful and the row,
             ' children and audit are left untouched.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
+            If outcome.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             If outcome.Result <> IMethodResult.MethodResultStatus.Successful Then Return outcome
 
             ' Test if deletion ok

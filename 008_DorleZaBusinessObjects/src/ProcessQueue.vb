@@ -1000,7 +1000,7 @@ Imports Torvovia.Interfaces
 
             'If the Enforce flag is set then we mark the record as deleted and return otherwise record deleted will be returned
 
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If
 

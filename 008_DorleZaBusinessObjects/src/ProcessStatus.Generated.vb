@@ -571,7 +571,7 @@ Partial Public Class ProcessStatus
 
       result = Me.OpenRecord(value)
 
-      If Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And (Not Me.EnforceDelete) Then
+      If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And (Not Me.EnforceDelete) Then
         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
       End If
 

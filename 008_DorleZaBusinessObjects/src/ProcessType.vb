@@ -757,7 +757,7 @@ Public Class ProcessType
             ' A deleted date earlier than the server's current date counts as already deleted.
             ' Success is returned without writing, audit or broadcast, unless EnforceDelete is
             ' set.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+            If result.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success) 'record is already deleted no need to delete again.
             End If
 

@@ -699,7 +699,7 @@ Imports DorleZa.Interfaces
 					' counts as deleted. Deleting it again returns Success without running the
 					' delete, unless EnforceDelete is set. The comparison uses server time,
 					' not the local clock.
-					If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+					If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
 						Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 					End If
 

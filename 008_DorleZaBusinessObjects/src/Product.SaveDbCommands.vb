@@ -437,7 +437,7 @@ Partial Public Class Product
             ' The server date is used rather than the local clock. A product whose DeletedDate
             ' is already past counts as deleted and reports OK without touching the database,
             ' unless EnforceDelete is set.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.OK)
+            If myResult.Result = IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.OK)
             If myResult.Result <> IMethodResult.MethodResultStatus.OK Then Return myResult
 
             ' The order matters. The delete check runs first, and children are removed before

@@ -661,7 +661,7 @@ End Function
                    ' If the stored DeletedDate is already earlier than the server date, the
                    ' record counts as deleted and OK is returned without writing anything, unless
                    ' EnforceDelete is set.
-                   If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (Not Me.EnforceDelete) Then Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK)
+                   If methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK AndAlso (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (Not Me.EnforceDelete) Then Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK)
                    Me.EnforceDelete = True
                    If methodResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK Then Return methodResult
                    methodResult = Me.DeleteRecordOK(value, True)

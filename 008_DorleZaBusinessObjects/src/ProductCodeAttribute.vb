@@ -532,7 +532,7 @@ Public Class ProductCodeAttribute
             ' deleted, and this returns Success without deleting again unless EnforceDelete is
             ' set. Server time is used rather than local time, so client clock drift does not
             ' affect this.
-            If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (EnforceDelete = False) Then
+            If rvo.Result = IMethodResult.MethodResultStatus.Success AndAlso (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (EnforceDelete = False) Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
             If rvo.Result <> IMethodResult.MethodResultStatus.Success Then

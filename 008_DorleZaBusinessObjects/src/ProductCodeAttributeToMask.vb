@@ -825,7 +825,7 @@ Public Class ProductCodeAttributeToMask
 
                     ' When DeletedDate is earlier than the server date and EnforceDelete is off,
                     ' the call reports Success without running the delete command.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not (EnforceDelete) Then
+                    If r.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not (EnforceDelete) Then
                         Return New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
                     End If
                     If r.Result <> IMethodResult.MethodResultStatus.Success Then

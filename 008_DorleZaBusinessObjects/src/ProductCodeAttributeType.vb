@@ -989,7 +989,7 @@ Public Class ProductCodeAttributeType
 												' A record whose DeletedDate is earlier than the
 												' server date is treated as already deleted and is
 												' left alone unless EnforceDelete is set.
-												If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+												If methodResult.Result = IMethodResult.MethodResultStatus.Pass AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
 
 														Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
 

@@ -922,11 +922,11 @@ Public Class ProductCodeFieldType
                     result = OpenRecord(value)
 
                     'Check if record has already been deleted
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If result.Result = IMethodResult.MethodResultStatus.Pass AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         ' A DeletedDate earlier than the server date counts as already deleted. It
                         ' is reported as Pass without touching the table unless EnforceDelete is
-                        ' set. "And" evaluates both sides, so the server date is queried even when
-                        ' EnforceDelete is True.
+                        ' set. "And" evaluates both sides, so once the open succeeded the server date is
+                        ' queried even when EnforceDelete is True.
                         Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
                     End If
 

@@ -937,7 +937,7 @@ Partial Public Class ProductCodeMask
                     ' A mask whose DeletedDate is earlier than the server date counts as already
                     ' deleted and returns Success without further work, unless EnforceDelete is
                     ' set.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If result.Result = MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(MethodResultStatus.Success)
                     End If
 

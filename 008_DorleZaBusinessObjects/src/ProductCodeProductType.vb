@@ -577,7 +577,7 @@ Public Class ProductCodeProductType
                ' A record whose deleted date is already before the server date counts as deleted.
                ' Unless EnforceDelete is set, the call returns success without touching the row
                ' again.
-               If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Me.EnforceDelete = False Then
+               If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Me.EnforceDelete = False Then
                    Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                End If
 

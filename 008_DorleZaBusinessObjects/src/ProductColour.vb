@@ -804,7 +804,7 @@ Public Class ProductColour
                     ' counts as already deleted and returns success without touching it or its
                     ' products, unless EnforceDelete is set. The server date is used, so the
                     ' client clock plays no part.
-                    If DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then
+                    If methodResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
 

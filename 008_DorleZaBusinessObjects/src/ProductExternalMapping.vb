@@ -680,7 +680,7 @@ Public Class ProductExternalMapping
             Dim methRes As IMethodResult = OpenRecord(value)
 
             ' Ensure record is not hidden
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+            If methRes.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
             If methRes.Result <> IMethodResult.MethodResultStatus.Success Then
                 Return methRes

@@ -480,7 +480,7 @@ Public Overrides Sub Clone()
             ' When DeletedDate is before the server date and EnforceDelete is off, this returns
             ' success without running the delete again. The server date is used so the client
             ' clock plays no part.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (Not EnforceDelete) Then
+            If returnValue.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (Not EnforceDelete) Then
               Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If
             If returnValue.Result <> IMethodResult.MethodResultStatus.Successful Then

@@ -660,7 +660,7 @@ Public Class ProductGeneration
                     methodResult = OpenRecord(value)
                     ' A deleted date already in the past counts as deleted. It returns Pass
                     ' without touching the row unless EnforceDelete is set.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If methodResult.Result = IMethodResult.MethodResultStatus.Pass AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Pass) ' Record already deleted.
                     End If
 

@@ -682,7 +682,7 @@ Imports DorleZa.Interfaces
 
                 ' A record counts as already deleted only when its DeletedDate is earlier than the
                 ' server's date. With EnforceDelete set, the delete goes ahead regardless.
-                If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+                If mr.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 If mr.Result <> IMethodResult.MethodResultStatus.Success Then Return mr
 
                 With mr

@@ -1366,7 +1366,7 @@ Public Class ProductIssue
 
                     '13/01/11 - if deleted date is lower than current server date and the record has 
                     'already been soft-deleted at the application level then dont delete again
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+                    If rslt.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                         ' Reached when this record's deleted date is already earlier than the
                         ' server's current date and the delete is not enforced. It counts as
                         ' already soft-deleted, so repeated deletes succeed without writing

@@ -850,7 +850,7 @@ Public Class ProductIssueLine
                         ' A record whose deleted date is already before the server date counts as
                         ' deleted. The call then succeeds without changing anything unless
                         ' EnforceDelete is set.
-                        If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                        If DeleteResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                         End If
 

@@ -1114,7 +1114,7 @@ Imports System.Runtime.Serialization
                     ' A record whose DeletedDate is already before the server date counts as
                     ' deleted, and success is returned with no further SQL. EnforceDelete
                     ' skips this shortcut.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+                    If mr.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
 

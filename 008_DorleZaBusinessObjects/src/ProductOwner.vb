@@ -882,7 +882,7 @@ Public Class ProductOwner
                     ' Unless EnforceDelete is set, a record whose DeletedDate is earlier than
                     ' the server date returns Ok here, and nothing is written, audited or
                     ' broadcast.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Ok)
+                    If resResult.Result = IMethodResult.MethodResultStatus.Ok AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Ok)
                     If resResult.Result <> IMethodResult.MethodResultStatus.Ok Then Return resResult
                     ' Warnings are ignored here whatever flag the caller passed. Only errors,
                     ' such as linked pack runs, stop the delete.

@@ -874,7 +874,7 @@ Public Class ProductPricingDate
                     rtnResult = Me.OpenRecord(value)
 
                     'Retrieve LastUpdate date here so we minimise concurrency problems
-                    If Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+                    If rtnResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                     If rtnResult.Result <> IMethodResult.MethodResultStatus.Success Then Return rtnResult
 

@@ -850,7 +850,7 @@ Public Class ProductRecall
                     ' counts as deleted, and success returns without touching the database
                     ' unless EnforceDelete is set. The comparison uses the server's date, not
                     ' the local clock.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

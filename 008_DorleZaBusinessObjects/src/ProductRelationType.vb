@@ -849,7 +849,7 @@ Public Class ProductRelationType
             ' If DeletedDate is earlier than the server's date, the record counts as already
             ' deleted and success is returned without deleting anything. Setting EnforceDelete
             ' skips this shortcut.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+            If oMsg.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                 ' add the date test in 
                 '----------------------
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)

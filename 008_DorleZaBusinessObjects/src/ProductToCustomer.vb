@@ -1060,7 +1060,7 @@ Partial Public Class ProductToCustomer
 
             ' Make sure the record exists in the database.
             deleteResult = OpenRecord(value)
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+            If deleteResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                 ' Always delete a record which has already been marked as deleted.
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If

@@ -650,7 +650,7 @@ Public Class ProductToIdentifyingTag
           Dim result1 As IMethodResult = OpenRecord(value)
           ' A row whose DeletedDate is already before the server date counts as deleted and is
           ' left as it is, unless EnforceDelete is set.
-          If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+          If result1.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
           End If
 

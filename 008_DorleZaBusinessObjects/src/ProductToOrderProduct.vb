@@ -892,7 +892,7 @@ Public Class ProductToOrderProduct
 
        'XCP80 (discussion on Friday 15-9-2017)
        'Only delete if not already deleted.
-       If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (EnforceDelete = False) Then
+       If r.Result = IMethodResult.MethodResultStatus.OK AndAlso (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (EnforceDelete = False) Then
          'Already deleted - return success.
          Return New MethodResult(IMethodResult.MethodResultStatus.OK)
        End If

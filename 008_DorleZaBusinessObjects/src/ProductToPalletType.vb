@@ -848,7 +848,7 @@ Public Class ProductToPalletType
                     ' A record whose DeletedDate is earlier than the server's current date counts
                     ' as already deleted. Unless EnforceDelete is set, this returns Success
                     ' without touching the database.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     If result.Result <> IMethodResult.MethodResultStatus.Success Then

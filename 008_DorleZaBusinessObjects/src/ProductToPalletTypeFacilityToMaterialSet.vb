@@ -890,7 +890,7 @@ Public Class ProductToPalletTypeFacilityToMaterialSet
 
                     '' Is delete allowed
                     '' 1. Can it be deleted
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     '' 2. Does the parent record have permission to be deleted

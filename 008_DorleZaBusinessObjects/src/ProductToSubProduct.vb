@@ -772,7 +772,7 @@ Public Class ProductToSubProduct
                     ' only gets past it if its DeletedDate is not before the server date.
                     myMethodResult = Me.OpenRecord(value)
                     'Test if Record Soft Deleted
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Ok) 'Record already soft deleted - delete not required - return success
+                    If myMethodResult.Result = IMethodResult.MethodResultStatus.Ok AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Ok) 'Record already soft deleted - delete not required - return success
                     If myMethodResult.Result <> IMethodResult.MethodResultStatus.Ok Then
                         Return myMethodResult
                     End If

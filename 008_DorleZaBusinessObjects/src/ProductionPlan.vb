@@ -978,7 +978,7 @@ Public Class ProductionPlan
             oMethRes = OpenRecord(value)
 
             'If enforce delete is true then we are deleting permanently, otherwise ignore if already deleted
-            If Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then
+            If oMethRes.Result = IMethodResult.MethodResultStatus.Succeeded AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Succeeded)
             End If
 

@@ -1223,7 +1223,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
         'but if it is a undelete plan then return success because the record is effectively deleted
         result = OpenRecord(value)
         ' Get last delete date
-        If DeletedDate() < MyBase.mSysArgs.GetServerDate(mDbTransaction) And enforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+        If result.Result = IMethodResult.MethodResultStatus.RecordFound AndAlso DeletedDate() < MyBase.mSysArgs.GetServerDate(mDbTransaction) And enforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         If result.Result <> IMethodResult.MethodResultStatus.RecordFound Then Return result
 

@@ -1013,8 +1013,8 @@ Partial Public Class ProductionPlanTemplate
                     myResult = OpenRecord(value)
                     ' When the opened record's DeletedDate is earlier than the server date and
                     ' EnforceDelete is off, this returns Success without deleting anything.
-                    ' The check runs before the open result is examined.
-                    If Me.DeletedDate.CompareTo(mSysArgs.GetServerDate(mDbTransaction)) < 0 And Me.EnforceDelete = False Then Return (New MethodResult(IMethodResult.MethodResultStatus.Success))
+                    ' The check runs only after the open succeeded.
+                    If myResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate.CompareTo(mSysArgs.GetServerDate(mDbTransaction)) < 0 And Me.EnforceDelete = False Then Return (New MethodResult(IMethodResult.MethodResultStatus.Success))
                     If myResult.Result <> IMethodResult.MethodResultStatus.Success Then Return myResult
                     'Check if ok to delete
                     myResult = DeleteRecordOK(value, True)

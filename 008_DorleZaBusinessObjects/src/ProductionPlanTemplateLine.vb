@@ -696,7 +696,7 @@ Public Class ProductionPlanTemplateLine : Inherits BaseBusinessClass
                     ' Unless EnforceDelete is set, a row whose DeletedDate is already earlier
                     ' than the server date counts as deleted. It returns Success without
                     ' running another delete.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If methodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

@@ -877,7 +877,7 @@ Public Class ProductionPlanTemplateToGrader
             ' deleted, and OK is returned without running the delete, unless EnforceDelete is set.
             ' OpenRecord has just loaded the row into this instance, replacing whatever it held
             ' before.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+            If mr.Result = IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.OK)
             End If
 

@@ -630,7 +630,7 @@ Public Class ProductionPlanToGrader
                         ' A record whose DeletedDate is earlier than the server date is
                         ' answered with success without touching the database, unless
                         ' EnforceDelete is set.
-                        If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+                        If result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                             Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
                         End If
 

@@ -491,7 +491,7 @@ Public Class ProductionPlanToOrderLine
                     callResult = Me.OpenRecord(value)
                     ' A DeletedDate earlier than the server date counts as already deleted. The
                     ' call then returns OK without touching the row, unless EnforceDelete is set.
-                    If Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+                    If callResult.Result = IMethodResult.MethodResultStatus.OK AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.OK)
                     End If
                     If callResult.Result <> IMethodResult.MethodResultStatus.OK Then Return callResult

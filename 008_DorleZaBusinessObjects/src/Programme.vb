@@ -847,7 +847,7 @@ Public Overrides Property ConcurTimeStamp() As Byte()
 
                     ' When DeletedDate is earlier than the server date and EnforceDelete is False,
                     ' this returns success without touching the row.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If mr.Result = IMethodResult.MethodResultStatus.SuccessWithResult AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.SuccessWithResult)
                     End If
 

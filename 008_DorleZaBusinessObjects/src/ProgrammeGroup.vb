@@ -745,7 +745,7 @@ Public Class ProgrammeGroup
             outcome = OpenRecord(value)
             ' A DeletedDate earlier than the server date is treated as already deleted. Unless
             ' EnforceDelete is set, success is returned without sending a command.
-            If DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Me.EnforceDelete = False Then
+            If outcome.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Me.EnforceDelete = False Then
                 'This record is already deleted!
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If

@@ -697,7 +697,7 @@ Partial	 Public Class Promotion
                     ' When DeletedDate is earlier than the server date and EnforceDelete is off,
                     ' success is returned and no delete command is issued. The comparison uses the
                     ' server clock, not the local one.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+                    If methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                         Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
                     End If
 

@@ -783,7 +783,7 @@ Public Class ProrateChargeMethod
             Dim result As IMethodResult = OpenRecord(value)
 
             '######## Enforce  the deleted date logic
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+            If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If
 

@@ -1293,7 +1293,7 @@ Public Class PurchaseOrder
                         ' A record whose DeletedDate is already earlier than the server date
                         ' counts as deleted. Without EnforceDelete, the call reports success
                         ' without touching children, the delete command or the audit.
-                        If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                        If myResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                         End If
 

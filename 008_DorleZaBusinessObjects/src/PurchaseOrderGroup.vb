@@ -776,7 +776,7 @@ Public Class PurchaseOrderGroup
       memMethodResult = OpenRecord(value)
       ' A DeletedDate before the server's date counts as already deleted and is reported as
       ' Passed, unless EnforceDelete is set.
-      If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+      If memMethodResult.Result = IMethodResult.MethodResultStatus.Passed AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
         ' Already deleted
         Return New MethodResult(IMethodResult.MethodResultStatus.Passed)
       End If

@@ -656,7 +656,7 @@ Public Class PurchaseOrderHandlingUnitSummary : Inherits BaseBusinessClass
             ' The deleted date is compared with the server's date, not the local clock. A record
             ' already carrying an earlier deleted date is reported as deleted successfully without
             ' further work, unless EnforceDelete is set.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+            If result.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
             If result.Result <> IMethodResult.MethodResultStatus.Success Then

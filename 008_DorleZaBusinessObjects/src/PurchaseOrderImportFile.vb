@@ -825,7 +825,7 @@ Public Class PurchaseOrderImportFile
                 Try
                     result = OpenRecord(value)
                     'If this class uses a DeletedDate checking flag and record is still active then don't delete record
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+                    If result.Result = MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                         Dim delResult As New MethodResult(MethodResultStatus.Success)
                         Return delResult
                     End If

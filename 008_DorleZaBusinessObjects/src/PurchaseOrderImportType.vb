@@ -649,7 +649,7 @@ Public Class PurchaseOrderImportType
             'open record before to ensure that it exists and has a current version of
             'the TimeStamp
             result = OpenRecord(value)
-            If DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+            If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
 

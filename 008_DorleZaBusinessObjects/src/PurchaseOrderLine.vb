@@ -1107,7 +1107,7 @@ Public Class PurchaseOrderLine
 					' Returns OK without touching the row when the loaded DeletedDate is earlier
 					' than the server's date and EnforceDelete is off. The server date is used,
 					' not the client clock.
-					If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.OK)
+					If result.Result = IMethodResult.MethodResultStatus.OK AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.OK)
 					If result.Result <> IMethodResult.MethodResultStatus.OK Then Return result
 					' Checks run in this order: delete permission, then child records, then the
 					' row itself. Any non-OK result stops the delete before the row command runs.

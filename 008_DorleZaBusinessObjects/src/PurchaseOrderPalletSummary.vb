@@ -823,7 +823,7 @@ Public Class PurchaseOrderPalletSummary
         ' A DeletedDate earlier than the server's current date counts as already deleted. Unless
         ' EnforceDelete is set, the call returns Success without touching the row. The comparison
         ' uses the server clock, not the local one.
-        If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+        If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
           Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         End If
         If result.Result = IMethodResult.MethodResultStatus.Success Then

@@ -750,7 +750,7 @@ Public Class PurchaseOrderPaymentGroup
             Dim result As IMethodResult = OpenRecord(value)
 
             ' if the deleted date mentioned lies before the today's date then consider recored is not deleted
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
+            If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
             If result.Result <> IMethodResult.MethodResultStatus.Successful Then Return result
 

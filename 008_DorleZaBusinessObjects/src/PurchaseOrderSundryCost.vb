@@ -957,7 +957,7 @@ Public Class PurchaseOrderSundryCost
                         ' shortcut.
                         actionResult = OpenRecord(value)
                         'If the record is already soft deleted and is not being deleted by the ClearData( function, just pass back success.
-                        If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New Core.MethodResult(IMethodResult.MethodResultStatus.Success)
+                        If actionResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New Core.MethodResult(IMethodResult.MethodResultStatus.Success)
                         If actionResult.Result <> IMethodResult.MethodResultStatus.Success Then
                             Return actionResult
                         End If

@@ -661,7 +661,7 @@ Public Class PurchaseOrderSundryCostProduct
                     ' The already-deleted test uses the server's date, not the local clock. A
                     ' DeletedDate earlier than that date counts as deleted and returns success at
                     ' once, unless EnforceDelete is set.
-                    If Me.DeletedDate() < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate() < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         '//It is already marked as deleted
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If

@@ -791,7 +791,7 @@ Public Class ReasonForLoss
 
             ' A DeletedDate earlier than the server date counts as already deleted. The call
             ' then reports success without touching the row, unless EnforceDelete is set.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If myMRet.Result = MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(MethodResultStatus.Successful)
             End If
 

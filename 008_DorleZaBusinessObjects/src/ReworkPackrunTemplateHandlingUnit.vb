@@ -682,7 +682,7 @@ Public Class ReworkPackrunTemplateHandlingUnit
             ' A DeletedDate earlier than the server date counts as already deleted, and Success is
             ' returned without touching the row. EnforceDelete bypasses this so the delete command
             ' still runs.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+            If actResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
 

@@ -743,8 +743,8 @@ Select Case mSysArgs.ClientType
 
                 ' A DeletedDate earlier than the server's current date is taken as already deleted
                 ' and reported as success without deleting again, unless EnforceDelete is set.
-                ' This check runs before the OpenRecord result is looked at.
-                If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                ' This check runs only after OpenRecord succeeded.
+                If myResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                     'Record Already DeletedDate
                     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                 End If

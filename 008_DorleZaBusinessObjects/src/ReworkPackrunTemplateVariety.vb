@@ -1006,7 +1006,7 @@ Public Class ReworkPackrunTemplateVariety
                     Dim result As IMethodResult = OpenRecord(value)
 
                     'If EnforceDelete is false and Deleted Date is set then also skip EXIT this suboutine
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (Not EnforceDelete) Then
+                    If result.Result = IMethodResult.MethodResultStatus.Ok AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (Not EnforceDelete) Then
                         'Record has already been deleted. DeleteDate should be -1.
                         'EnforceDelete is usually only used by the undelete and comms archive database access code.
                         Return New MethodResult(IMethodResult.MethodResultStatus.Ok)

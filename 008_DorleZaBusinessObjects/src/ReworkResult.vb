@@ -684,7 +684,7 @@ Public Class ReworkResult : Inherits BaseBusinessClass
                     ' A record whose DeletedDate is earlier than the server time counts as
                     ' already deleted and returns success without any further work, unless
                     ' EnforceDelete is set.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If deleteResults.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
                     If deleteResults.Result <> IMethodResult.MethodResultStatus.Successful Then

@@ -897,7 +897,7 @@ Public Class ReworkRun
                     ' A DeletedDate earlier than the server time counts as already deleted.
                     ' Without EnforceDelete the call then reports Success and does nothing
                     ' more.
-                    If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
+                    If cr.Result = IMethodResult.MethodResultStatus.Success AndAlso (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     If cr.Result <> IMethodResult.MethodResultStatus.Success Then Return cr

@@ -788,7 +788,7 @@ Public Class ReworkRunLabourUnits
                     ' A record whose DeletedDate is earlier than the server date counts as already
                     ' deleted. It returns OK with nothing done unless EnforceDelete is set. The
                     ' server date is used, not the local clock.
-                    If DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then
+                    If result.Result = IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.OK)
                     End If
                     If result.Result <> IMethodResult.MethodResultStatus.OK Then Return result

@@ -919,7 +919,7 @@ Public Class ReworkRunPack
                    objError = OpenRecord(value)
 
                    ' deleted previously so just record set deleted = true
-                   If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+                   If objError.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                        Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                    End If
 

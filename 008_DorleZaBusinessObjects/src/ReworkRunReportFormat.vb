@@ -806,8 +806,8 @@ Public Class ReworkRunReportFormat : Inherits BaseBusinessClass
             ' A record whose DeletedDate is already before the server's date counts as deleted,
             ' and deleting it again returns Passed without changes unless EnforceDelete is set.
             ' The server date is used so the client clock plays no part. Because this is And, not
-            ' AndAlso, GetServerDate is always called.
-            If (Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction)) And Not Me.EnforceDelete Then
+            ' AndAlso, GetServerDate is called whenever the open succeeded.
+            If mr.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Passed AndAlso (Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction)) And Not Me.EnforceDelete Then
                 Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Passed)
             End If
             If mr.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Passed Then Return mr

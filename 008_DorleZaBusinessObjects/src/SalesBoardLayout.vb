@@ -773,7 +773,7 @@ Public Class SalesBoardLayout
 
             ' A DeletedDate earlier than the server's current date counts as already deleted.
             ' Unless EnforceDelete is set, the method returns eOK without writing anything.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+            If tempMethodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.eOK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                 ' already deleted.
                 Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.eOK)
             End If

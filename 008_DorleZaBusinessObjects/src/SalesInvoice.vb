@@ -801,7 +801,7 @@ Public Class SalesInvoice
                         Dim rtn As IMethodResult = OpenRecord(value)
 
                         'Note: Check that the relevant records have been physically deleted
-                        If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not (EnforceDelete) Then 'Client Record not already set as 'physically' deleted
+                        If rtn.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not (EnforceDelete) Then 'Client Record not already set as 'physically' deleted
                             ' When EnforceDelete is off and the record's DeletedDate is
                             ' earlier than the server's current date, this returns Success
                             ' without deleting the row, the children or the audit.

@@ -555,7 +555,7 @@ Public Class SalesInvoiceFileImportFormat
             result = OpenRecord(value)
             ' A record whose DeletedDate is before the server date counts as already deleted and
             ' returns success without running the delete again, unless EnforceDelete is set.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If result.Result = MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 ' if being deleted already no need to do it again.
                 Return New MethodResult(MethodResultStatus.Success)
             End If

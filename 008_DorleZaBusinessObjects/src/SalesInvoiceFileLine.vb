@@ -889,7 +889,7 @@ Public Class SalesInvoiceFileLine
                     ' A line whose DeletedDate is already earlier than the server date is
                     ' treated as already deleted, and Success is returned without running the
                     ' delete. Setting EnforceDelete skips this shortcut.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If Result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     If Result.Result <> IMethodResult.MethodResultStatus.Success Then

@@ -552,7 +552,7 @@ Imports Torvovia.Interfaces
       ' A record whose DeletedDate is before the server date counts as already deleted and returns
       ' success, unless EnforceDelete is set. Server time is used, not local time, so client
       ' clocks do not affect this.
-      If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And EnforceDelete = False Then
+      If myRtn.Result = IMethodResult.MethodResultStatus.Successful AndAlso (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And EnforceDelete = False Then
         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
       End If
       If myRtn.Result <> IMethodResult.MethodResultStatus.Successful Then

@@ -888,7 +888,7 @@ Imports Torvovia.Interfaces
 
                     ' A record whose DeletedDate is before the server date is treated as already
                     ' deleted and reported OK with no further write, unless EnforceDelete is set.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If oResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK)
                     End If
 

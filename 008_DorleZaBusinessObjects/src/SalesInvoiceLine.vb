@@ -844,7 +844,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEve
 		' An active row holds EmptyDateValue, so this test treats a row as already deleted
 		' only when its DeletedDate lies before the server date. EnforceDelete bypasses the
 		' shortcut so the delete runs again.
-		If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+		If datastr.Result = IMethodResult.MethodResultStatus.EditOK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
 			'Already deleted
 			Return New MethodResult(IMethodResult.MethodResultStatus.EditOK)
 		End If

@@ -808,7 +808,7 @@ Public Class SalesInvoiceLineBatchQuantities
                     ' A record whose DeletedDate is earlier than the server date counts as already
                     ' deleted and returns Success without running the delete again, unless
                     ' EnforceDelete is set.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If IDeleteStatus.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     If IDeleteStatus.Result <> IMethodResult.MethodResultStatus.Success Then

@@ -763,7 +763,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                     ' A record whose DeletedDate is earlier than the server's date counts as
                     ' already deleted. It returns Succeeded without running the delete command
                     ' unless EnforceDelete is set.
-                    If DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+                    If objectResult.Result = IMethodResult.MethodResultStatus.Succeeded AndAlso DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Succeeded)
                     End If
                     If objectResult.Result <> IMethodResult.MethodResultStatus.Succeeded Then Return objectResult

@@ -944,7 +944,7 @@ Public Class SalesModifier
             Case Else
                 Try
                     result = OpenRecord(value)
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then Return New MethodResult(MethodResultStatus.Successful)
+                    If result.Result = MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then Return New MethodResult(MethodResultStatus.Successful)
                     If result.Result <> MethodResultStatus.Successful Then Return result
 
                     result = DeleteRecordOK(value, True)

@@ -847,7 +847,7 @@ Public Class ScaleRebate : Inherits BaseBusinessClass
                     ' A record whose DeletedDate is already before the server date counts as
                     ' deleted. It returns Success without any change unless EnforceDelete is
                     ' set.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     If result.Result <> IMethodResult.MethodResultStatus.Success Then

@@ -627,7 +627,7 @@ Public Class ScaleRebateRates
             ' Read existing record
             result = OpenRecord(value)
             'Check if already deleted
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If result.Result = IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.NoAction)
             End If
             If result.Result <> IMethodResult.MethodResultStatus.OK Then Return result

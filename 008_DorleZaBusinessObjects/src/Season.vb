@@ -908,8 +908,8 @@ Public Class Season
 
                     ' The row is opened first. A DeletedDate earlier than the server date is
                     ' treated as already deleted and returns Successful, unless EnforceDelete
-                    ' is set. This test runs before the open result is checked.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+                    ' is set. This test runs only after the open succeeded.
+                    If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                         ' Already deleted.
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If

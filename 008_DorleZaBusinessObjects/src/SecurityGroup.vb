@@ -1085,7 +1085,7 @@ Public Class SecurityGroup
             ' reads whatever DeletedDate holds at that point.
             mr = Me.OpenRecord(value)
             'If soft deleted we must get return method result for re-activate or will loose it!
-            If Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If mr.Result = MethodResultStatus.Successful AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(MethodResultStatus.Successful) ' Record deleted OK
             End If
             If mr.Result <> MethodResultStatus.Successful Then

@@ -939,8 +939,8 @@ Public Class SecurityGroupFunctionality
 
                     ' A DeletedDate earlier than the server date counts as already deleted,
                     ' and Success is returned without running a delete unless EnforceDelete is
-                    ' set. And, not AndAlso, is used here, so GetServerDate is always called.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    ' set. And, not AndAlso, is used here, so GetServerDate is called whenever the open succeeded.
+                    If methodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         ' Have already been deleted
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If

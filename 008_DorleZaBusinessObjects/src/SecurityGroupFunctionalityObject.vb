@@ -761,7 +761,7 @@ Partial Public Class SecurityGroupFunctionalityObject
             '   check record has been opened
             methodResult = OpenRecord(value)
 
-            If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False) Then
+            If methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Ok AndAlso (DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False) Then
                 Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Ok)
             End If
 

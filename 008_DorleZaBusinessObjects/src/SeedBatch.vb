@@ -1299,7 +1299,7 @@ Public Class SeedBatch
 
             myResults = OpenRecord(value)
             'Soft Delete
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+            If myResults.Result = IMethodResult.MethodResultStatus.Complete AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
             End If
 

@@ -884,7 +884,7 @@ Public Class SeedBatchToPicker
                     Try
                         myResult = Me.OpenRecord(value)
                         '## Can't delete records prior to the current DeletedDate unless we are doing an enforced delete
-                        If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+                        If myResult.Result = IMethodResult.MethodResultStatus.SuccessWithResults AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                             Return New MethodResult(IMethodResult.MethodResultStatus.SuccessWithResults)
                         End If
 

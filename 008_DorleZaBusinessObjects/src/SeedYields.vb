@@ -789,7 +789,7 @@ Public Class SeedYields
 
 					' A DeletedDate earlier than the server's current date returns Success
 					' without another write, unless EnforceDelete is set.
-					If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+					If DeleteRecord.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
 						DeleteRecord = New MethodResult(IMethodResult.MethodResultStatus.Success)
 						Exit Function
 					End If

@@ -1395,7 +1395,7 @@ Public Class ServiceInvoice
 
 			' When EnforceDelete is off and DeletedDate is earlier than the server date,
 			' nothing is deleted and Success is returned.
-			If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+			If results.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
 				Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 			End If
 

@@ -912,10 +912,10 @@ Imports System.Data.SqlClient
         Case Else
           Try
             result = OpenRecord(value)
-            ' This check runs before the open result is examined. A line whose DeletedDate is
+            ' This check runs only after the open succeeded. A line whose DeletedDate is
             ' earlier than the server date counts as already deleted and returns Success, unless
             ' EnforceDelete is set.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
               Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
             If result.Result <> IMethodResult.MethodResultStatus.Success Then

@@ -965,7 +965,7 @@ Imports System.Runtime.Serialization
 
             Dim result As IMethodResult = Me.OpenRecord(value)
             '*** Check Enforce Delete - perform soft delete if date not passed
-            If Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
+            If result.Result = IMethodResult.MethodResultStatus.Complete AndAlso Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
 
                 'Record was Deleted in the past, so no need to update
                 Return New MethodResult(IMethodResult.MethodResultStatus.Complete)

@@ -912,7 +912,7 @@ Dim filterArgs As FilterArguments
 dalMr = OpenRecord(value)
 
 ' 0) If soft deleting or ignore deleted is true then skip this check
-If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+If dalMr.Result = MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
 Return New MethodResult(MethodResultStatus.Success)
 End If
 

@@ -673,7 +673,7 @@ Public Class ServiceInvoiceServiceTypePackrunType
 
             ' A DeletedDate earlier than the server date counts as already deleted. The call then
             ' returns success without writing, unless EnforceDelete is set.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+            If result.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
 

@@ -732,7 +732,7 @@ Public Class ServiceInvoiceServiceTypePoorQualityLine
                     ' A record whose DeletedDate is earlier than the server date is treated as
                     ' already deleted. Complete is returned without running the delete, unless
                     ' EnforceDelete is set.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+                    If result.Result = IMethodResult.MethodResultStatus.Complete AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
                     End If
 

@@ -654,7 +654,7 @@ Public Class ServiceInvoiceStatus
             Dim result As IMethodResult = Me.OpenRecord(value)
 
             'OK to delete??? 
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If result.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 'record is already marked as deleted - nothing to do.
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If

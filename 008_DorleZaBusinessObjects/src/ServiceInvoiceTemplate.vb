@@ -967,7 +967,7 @@ Imports System.Data.Common
             ' This check runs right after the open. When DeletedDate is earlier than the server
             ' date and EnforceDelete is off, the method returns success without running the
             ' delete, the audit or the broadcast.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
             If result.Result <> IMethodResult.MethodResultStatus.Success Then

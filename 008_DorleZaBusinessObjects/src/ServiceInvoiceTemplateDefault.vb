@@ -989,7 +989,7 @@ Imports System.Data.SqlClient
                     ' counts as already deleted, and the method returns success without doing any
                     ' more work. Setting EnforceDelete goes past this check and runs the full
                     ' delete path again.
-                    If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+                    If Method_Result.Result = IMethodResult.MethodResultStatus.Success AndAlso (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     If Method_Result.Result <> IMethodResult.MethodResultStatus.Success Then Return Method_Result
 
                     Method_Result = DeleteRecordOK(value, True)

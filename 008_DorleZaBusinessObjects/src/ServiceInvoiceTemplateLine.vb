@@ -1005,7 +1005,7 @@ Public Class ServiceInvoiceTemplateLine
             ' A record whose DeletedDate is already earlier than the server date is treated as
             ' already deleted and reported as a success, with no child or audit work, unless
             ' EnforceDelete is set.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If
 

@@ -621,7 +621,7 @@ Imports System.ComponentModel
 					' Compared with the server date, not the local clock. A record whose
 					' DeletedDate is already earlier than that is treated as deleted and
 					' returns Good without touching the database, unless EnforceDelete is set.
-					If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Good)
+					If result.Result = IMethodResult.MethodResultStatus.Good AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Good)
 					If (result.Result <> IMethodResult.MethodResultStatus.Good) Then Return result
 					result = DeleteRecordOK(value, True)
 					If (result.Result <> IMethodResult.MethodResultStatus.Good) Then Return result

@@ -969,7 +969,7 @@ Public Class ServiceInvoiceType
                     ' A DeletedDate before the server's current date means the record is
                     ' already deleted. It returns Success without repeating the delete, unless
                     ' EnforceDelete is set. The server date is used, not the local clock.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If myReturnResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)  'record is already deleted
                     End If
                     If myReturnResult.Result <> IMethodResult.MethodResultStatus.Success Then Return myReturnResult

@@ -751,7 +751,7 @@ Public Class ShiftType
             m = OpenRecord(value)
 
             ' check to see if we want to enforce delete
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If m.Result = IMethodResult.MethodResultStatus.SUCCESS AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
             End If
 

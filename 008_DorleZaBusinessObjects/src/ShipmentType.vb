@@ -731,7 +731,7 @@ Partial Public Class ShipmentType
                     Dim deleteResult As IMethodResult = OpenRecord(value)
 
                     'Check whether the record has already been deleted.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If deleteResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         ' Already deleted - a reactivate (ReActivateRecord) must be performed before a new delete.
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If

@@ -985,7 +985,7 @@ Public Class ShippingCompany
                     myMethodResult = Me.OpenRecord(value)
                     '//  Is the current customer has been deleted (I know it sounds a little strange).
                     '//  I'm enforcing the delete as the record has already been deleted.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+                    If myMethodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                         '//  No harm in silently processing again (deleting an already deleted record) when delete is not enforced.
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If

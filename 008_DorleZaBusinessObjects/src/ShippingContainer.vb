@@ -874,7 +874,7 @@ Public Class ShippingContainer
                     ' A record whose DeletedDate is already before the server date counts as
                     ' deleted. It returns Success without another write unless EnforceDelete
                     ' is set.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If resultCheck.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     If resultCheck.Result <> IMethodResult.MethodResultStatus.Success Then

@@ -476,7 +476,7 @@ Public Class StockTakeGroup
                     'Open the current dataRow for pending delete
                     Dim methodResult As IMethodResult = OpenRecord(value)
 
-                    If Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then
+                    If methodResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
                     If methodResult.Result <> IMethodResult.MethodResultStatus.Successful Then Return methodResult

@@ -756,7 +756,7 @@ Partial Public Class StorageType
           ' A DeletedDate earlier than server time is taken to mean the record is already deleted,
           ' and Success is returned with nothing written. EnforceDelete bypasses this so a delete
           ' is forced.
-          If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+          If rtnResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
           End If
 

@@ -785,7 +785,7 @@ Public Class SubVariety
                     ' The order is open, DeleteRecordOK, DeleteChildren, then the delete command,
                     ' audit and broadcast. Any failing step returns its result before the delete
                     ' command runs.
-                    If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (Not EnforceDelete) Then
+                    If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (Not EnforceDelete) Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
                     If (result.Result <> IMethodResult.MethodResultStatus.Successful) Then Return result

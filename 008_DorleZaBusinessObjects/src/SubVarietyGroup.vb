@@ -677,7 +677,7 @@ Public Class SubVarietyGroup
             Dim mrOK As IMethodResult = Me.OpenRecord(value)
             ' Check that the record to be deleted is not in a locked down period
             ' This only applies fromm the user inteface.
-            If Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+            If mrOK.Result = IMethodResult.MethodResultStatus.success AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.success)
             End If
 

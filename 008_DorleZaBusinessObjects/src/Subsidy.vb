@@ -906,7 +906,7 @@ Imports System.Reflection
                 Try
                     result = OpenRecord(value)
 
-                    If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False) Then
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso (DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False) Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

@@ -1089,10 +1089,10 @@ Imports Torvovia.Interfaces
                     ' treated as already deleted, and the call returns Success without
                     ' touching it, unless EnforceDelete is set. A live record holds
                     ' EmptyDateValue, so it only reaches the delete below while that value is
-                    ' not earlier than the server date. This test runs before the OpenRecord
-                    ' result is checked. And is not short-circuiting, so GetServerDate is
-                    ' called every time.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    ' not earlier than the server date. This test runs only after OpenRecord
+                    ' succeeded. And is not short-circuiting, so GetServerDate is
+                    ' then called every time.
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

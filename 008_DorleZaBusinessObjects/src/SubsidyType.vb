@@ -674,7 +674,7 @@ Public Class SubsidyType
       result = OpenRecord(value)
       ' A DeletedDate earlier than the server date is treated as already deleted and returns
       ' success without another delete, unless EnforceDelete is set.
-      If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+      If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
       End If
       If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result

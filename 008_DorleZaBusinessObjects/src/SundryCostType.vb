@@ -1263,7 +1263,7 @@ Public Class SundryCostType
             ' A DeletedDate earlier than the server's date counts as already deleted. Without
             ' EnforceDelete the call then succeeds and nothing is changed. The server date is
             ' used so that client clocks do not matter.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+            If Result.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
 
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If

@@ -776,7 +776,7 @@ Public Class SundryCostTypeGrade
 
 			'If the DeletedDate has a value then the record is already deleted.
 			'Deleting a deleted record may cause an error.
-			If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+			If mthdResult.Result = 1 AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
 				Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 			End If
 

@@ -799,7 +799,7 @@ Public Class SundryCostTypeHandlingUnit
         Try
             Dim result As IMethodResult = OpenRecord(value)
             'If soft deleted and a soft delete is to be performed then exit. (Nothing to do).
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.OK)
+            If result.Result = IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.OK)
             If result.Result <> IMethodResult.MethodResultStatus.OK Then Return result
             ' ignoreWarnings is passed as True, so only errors, not warnings, can stop the
             ' delete from this point.

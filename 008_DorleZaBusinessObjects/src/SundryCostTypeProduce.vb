@@ -681,7 +681,7 @@ Public Class SundryCostTypeProduce
                     ' Find the record if it exists.
                     ' else we will get a concurrent error when deleting.
                     res = OpenRecord(value)
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If res.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful)
                     End If
                     If res.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then Return res

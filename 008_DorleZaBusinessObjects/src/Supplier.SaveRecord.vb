@@ -462,7 +462,7 @@ Partial Public Class Supplier
                     ' A DeletedDate before the server date means the record is already deleted.
                     ' Without EnforceDelete it returns Success and changes nothing. The server
                     ' clock is used, not the client's.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (Not EnforceDelete) Then
+                    If mr.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (Not EnforceDelete) Then
                         'record has already been deleted and enforcedelete not chosen so do not delete
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If

@@ -793,7 +793,7 @@ Public Class SupplierCostsTemplates : Inherits BaseBusinessClass
                     ' A record whose DeletedDate is already earlier than the server's date
                     ' counts as deleted and returns success without touching it again.
                     ' EnforceDelete overrides this and deletes it anyway.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then  '' if already deleted
+                    If res.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then  '' if already deleted
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
 

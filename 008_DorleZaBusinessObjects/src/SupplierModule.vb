@@ -1319,7 +1319,7 @@ Public Class SupplierModule
 			' A record whose DeletedDate is already before the server's date counts as deleted and
 			' returns Pass with no further action, unless EnforceDelete is set. The server's clock
 			' is used here, not the local one.
-			If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+			If myResult.Result = IMethodResult.MethodResultStatus.Pass AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
 				Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
 			End If
 

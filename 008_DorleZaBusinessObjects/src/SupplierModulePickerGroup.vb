@@ -720,7 +720,7 @@ Public Class SupplierModulePickerGroup
             Dim result As IMethodResult = OpenRecord(value)
             ' A record whose DeletedDate is earlier than the server date counts as already
             ' deleted, and unless EnforceDelete is set it returns Successful without touching it.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If result.Result = MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(MethodResultStatus.Successful)
             End If
             If result.Result <> MethodResultStatus.Successful Then Return result

@@ -682,7 +682,7 @@ Public Class SupplierProductDeductionDefault
 						' is the database value.
 						result = OpenRecord(value)
 						'	Is this record waiting to be deleted?
-						If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+						If result.Result = IMethodResult.MethodResultStatus.OK AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
 							'	Yes - Record already deleted
 							Return New MethodResult(IMethodResult.MethodResultStatus.OK)
 						End If

@@ -994,8 +994,8 @@ Public Class SupplierProductPricing : Inherits BaseBusinessClass
                     result = OpenRecord(value)
                     ' A record whose DeletedDate is already before the server's current date is
                     ' treated as deleted and reported as Success, unless EnforceDelete is set. And
-                    ' does not short-circuit, so the server date is fetched every time.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    ' does not short-circuit, so the server date is fetched whenever the open succeeded.
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

@@ -785,7 +785,7 @@ Public Class SupplierSpecificVariety
                         ' A record whose DeletedDate is already before the server date is taken as
                         ' deleted and returns success without running the delete, unless
                         ' EnforceDelete is set.
-                        If Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not (Me.EnforceDelete) Then
+                        If mr.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not (Me.EnforceDelete) Then
                             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                         End If
 

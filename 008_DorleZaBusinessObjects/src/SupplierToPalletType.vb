@@ -770,7 +770,7 @@ Public Class SupplierToPalletType
 
                     ' Returns Success without running the delete when the stored deleted date
                     ' is earlier than the server date and EnforceDelete is off.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If Result.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

@@ -741,7 +741,7 @@ Public ReadOnly Property CreatedDateTime() As DateTime
                     ' A record whose DeletedDate is earlier than the server date counts as already
                     ' deleted. It returns Success without touching children or the row, unless
                     ' EnforceDelete is set.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then
+                    If oResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

@@ -1613,7 +1613,7 @@ Public Class SupplyPlanLine
 
           ' A row whose DeletedDate is earlier than the server date returns Success here without
           ' further work, unless EnforceDelete is set.
-          If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+          If rc.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
 
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 

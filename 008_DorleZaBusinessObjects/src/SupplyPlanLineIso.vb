@@ -695,7 +695,7 @@ Imports Torvovia.Interfaces
                     Dim result As IMethodResult = OpenRecord(value)
 
 
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         'Record has been enforce deleted elsewhere, and can't be undeleted, on each subsequent 'soft' delete - do nothing, as not concurrency error
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If

@@ -942,7 +942,7 @@ Public Class TagType
                     ' The record is opened first so DeletedDate and the other fields reflect
                     ' the stored row before any delete checks run.
                     result = Me.OpenRecord(value)
-                    If ((Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete) Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
+                    If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso ((Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete) Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     If result.Result <> IMethodResult.MethodResultStatus.Successful Then
                         Return result
                     End If

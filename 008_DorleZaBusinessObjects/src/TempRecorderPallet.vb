@@ -703,7 +703,7 @@ Public Class TempRecorderPallet
                     ' A row already marked deleted before the server's current date is treated as
                     ' done. Success is returned without touching the database unless EnforceDelete
                     ' is set, so repeat deletes are harmless.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If mr1.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     If mr1.Result <> IMethodResult.MethodResultStatus.Success Then

@@ -777,9 +777,9 @@ Partial Public Class TemperatureSet
 
           ' A record whose DeletedDate is already earlier than the server date counts as
           ' deleted, so success is returned at once without the checks or the delete command.
-          ' EnforceDelete skips this shortcut. This test runs before the OpenRecord result is
-          ' examined.
-          If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+          ' EnforceDelete skips this shortcut. This test runs only after OpenRecord has
+          ' succeeded.
+          If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
           End If
           If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result

@@ -789,7 +789,7 @@ Inherits BaseBusinessClass
 
           ' When the stored DeletedDate is earlier than the server date and EnforceDelete is off,
           ' success is returned and no row is removed.
-          If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+          If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
           End If
 

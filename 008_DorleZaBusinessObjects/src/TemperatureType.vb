@@ -669,7 +669,7 @@ Public Class TemperatureType
 					'Open record to check current status
 					result = OpenRecord(value)
 					'No need to process record if already deleted. Nothing to do.
-					If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+					If result.Result = IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
 						Return New MethodResult(IMethodResult.MethodResultStatus.OK)
 					End If
 

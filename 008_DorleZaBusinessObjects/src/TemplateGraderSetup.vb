@@ -1000,7 +1000,7 @@ Public Class TemplateGraderSetup
                     ' deleted, or as changed since it was read, and returns Success without
                     ' further action. EnforceDelete bypasses this so child records can be removed
                     ' before their parent.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+                    If deleteResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     If deleteResult.Result <> IMethodResult.MethodResultStatus.Success Then Return deleteResult
                     ' Any error or warning from DeleteRecordOK stops the delete before children
                     ' are touched.

@@ -709,7 +709,7 @@ Public Class TemplateGraderSetupToGrader
             ' A record whose DeletedDate is earlier than the server's current date counts as
             ' already deleted, and Success is returned without deleting again. EnforceDelete
             ' bypasses this.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
             'If record does not exist or is archived then return the error

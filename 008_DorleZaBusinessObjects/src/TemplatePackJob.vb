@@ -2024,7 +2024,7 @@ Partial Public Class TemplatePackJob
             ' A record whose DeletedDate is already before the server date counts as deleted
             ' and returns success with no further work, unless EnforceDelete is set. The
             ' comparison uses the server's date, not the client clock.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 'Record already deleted.
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If

@@ -631,7 +631,7 @@ Public Class TemplatePackJobPalletIndicator
                         ' already counts as deleted. The method then returns Success without
                         ' touching the row, so repeated deletes do nothing, unless EnforceDelete
                         ' asks for the row to be removed.
-                        If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                        If rResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                             Return New MethodResult(IMethodResult.MethodResultStatus.Success) 'This method shouldn't leave expired items
 
                         ElseIf rResult.Result <> IMethodResult.MethodResultStatus.Success Then

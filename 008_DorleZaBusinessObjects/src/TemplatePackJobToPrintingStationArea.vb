@@ -633,7 +633,7 @@ Imports System.Runtime.Serialization
                 Try
                     imr = Me.OpenRecord(value)
                     'If this is already deleted - exit with success
-                    If Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Me.EnforceDelete = False Then
+                    If imr.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Me.EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

@@ -783,7 +783,7 @@ Public Class ThroughputChargeRate
             ' A DeletedDate earlier than the server's current date, with EnforceDelete off,
             ' makes the call return Success with no further check or write. The server date is
             ' used rather than the local clock.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If m.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success) ' Become a no-op and just exit ! 
             End If
             If Not m.Result = IMethodResult.MethodResultStatus.Success Then

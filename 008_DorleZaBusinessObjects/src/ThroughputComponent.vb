@@ -718,7 +718,7 @@ Public Class ThroughputComponent
           ' A record whose DeletedDate is before the server date counts as already deleted.
           ' Unless EnforceDelete is set, the method returns success without touching it or its
           ' rates.
-          If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+          If methResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
           End If
           If methResult.Result <> IMethodResult.MethodResultStatus.Successful Then

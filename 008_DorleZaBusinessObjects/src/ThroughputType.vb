@@ -652,7 +652,7 @@ Public Class ThroughputType
                     ' A DeletedDate earlier than the server's current date is treated as already
                     ' deleted, and success is returned without touching the database.
                     ' EnforceDelete bypasses this so that a forced delete still runs.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If methodResult.Result = IMethodResult.MethodResultStatus.SUCCESS AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         'already deleted so just exit
                         Return New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
                     End If

@@ -1034,7 +1034,7 @@ Partial Public Class ThroughputTypeComponentRate
                     ' When the stored DeletedDate is earlier than the server date, the call ends
                     ' with Success and deletes nothing, unless EnforceDelete is set. This compares
                     ' against the server clock, not the local one.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

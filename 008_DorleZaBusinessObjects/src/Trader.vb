@@ -844,7 +844,7 @@ Public Class Trader
       'Open record.
       deleteResult = OpenRecord(value)
 
-      If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+      If deleteResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
       If deleteResult.Result <> IMethodResult.MethodResultStatus.Success Then Return deleteResult
 

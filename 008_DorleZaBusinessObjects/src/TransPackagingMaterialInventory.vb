@@ -1361,7 +1361,7 @@ Public Class TransPackagingMaterialInventory
                     'Opens the Record so that it's data can be Broadcast after deletion
                     Dim result = OpenRecord(value)
                     'Check if record is already deleted and ignore as per DeletedDate field
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If result.Result = IMethodResult.MethodResultStatus.Pass AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Pass)
                     End If
                     If result.Result <> IMethodResult.MethodResultStatus.Pass Then Return result

@@ -864,7 +864,7 @@ Public Class TransPalletPrintJob
 
                     ' A DeletedDate earlier than the server date counts as already deleted. Unless
                     ' EnforceDelete is set, Success is returned and the row is left untouched.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
+                    If retStatus.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

@@ -1313,7 +1313,7 @@ Public Class TransportCompany
             ' EnforceDelete is set. For this to let live records through, a live record's
             ' DeletedDate must never compare earlier than the server date. The server's clock is
             ' used here, not the local one.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If rslt.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
 

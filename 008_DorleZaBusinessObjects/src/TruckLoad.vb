@@ -1162,7 +1162,7 @@ Public Class TruckLoad
                     ' is treated as deleted. It returns Success without being deleted again,
                     ' unless EnforceDelete is set. The server time is read within
                     ' mDbTransaction.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     ElseIf Not (result.Result = IMethodResult.MethodResultStatus.Success) Then
                         Return result

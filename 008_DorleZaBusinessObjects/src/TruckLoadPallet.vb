@@ -1088,8 +1088,8 @@ Public Class TruckLoadPallet
                     result = OpenRecord(value)
                     ' With EnforceDelete False, a row whose DeletedDate is earlier than the server
                     ' date is reported as deleted and nothing more is done. And evaluates both
-                    ' sides, so GetServerDate runs on every local delete.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    ' sides, so GetServerDate runs on every local delete whose open succeeded.
+                    If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     Else
                         If result.Result <> IMethodResult.MethodResultStatus.Successful Then Return result

@@ -779,7 +779,7 @@ Public Class TruckLoadReportFormat
             myResult = OpenRecord(value)
             ' A record whose DeletedDate is earlier than the server date is treated as already
             ' deleted and returns success without writing again, unless EnforceDelete is set.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+            If myResult.Result = IMethodResult.MethodResultStatus.success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.success)
             End If
             If myResult.Result <> IMethodResult.MethodResultStatus.success Then

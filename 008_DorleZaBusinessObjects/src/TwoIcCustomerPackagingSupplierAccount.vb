@@ -931,7 +931,7 @@ Public Class TwoIcCustomerPackagingSupplierAccount
                         ' A record whose DeletedDate is earlier than the server date is
                         ' treated as already deleted. Without EnforceDelete the call reports
                         ' success and changes nothing.
-                        If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                        If result.Result = IMethodResult.MethodResultStatus.SuccessOK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                             Return New MethodResult(IMethodResult.MethodResultStatus.SuccessOK)
                         End If
 

@@ -822,7 +822,7 @@ Public Class TwoIcTransportCompanyPackagingSupplierAccount
 
           ' Unless EnforceDelete is set, a record whose DeletedDate is already earlier than the
           ' server date is reported as deleted. The delete is not run again.
-          If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+          If deleteResult.Result = IMethodResult.MethodResultStatus.OK AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
             Return New MethodResult(IMethodResult.MethodResultStatus.OK)
           End If
 

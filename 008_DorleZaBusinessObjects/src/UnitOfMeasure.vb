@@ -681,7 +681,7 @@ Public Class UnitOfMeasure
             ' A record whose DeletedDate is before the server's current date is treated as already
             ' deleted, and Ok is returned without running the delete again. EnforceDelete = True
             ' bypasses this and runs the delete anyway.
-            If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And EnforceDelete = False Then
+            If myResult.Result = IMethodResult.MethodResultStatus.Ok AndAlso (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And EnforceDelete = False Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Ok)
             End If
             If (myResult.Result <> IMethodResult.MethodResultStatus.Ok) Then

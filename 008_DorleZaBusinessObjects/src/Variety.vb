@@ -877,7 +877,7 @@ Public Class Variety
             ' A DeletedDate earlier than the server's clock counts as already deleted, and the
             ' call returns Success with nothing done. EnforceDelete overrides this so the delete
             ' goes ahead.
-            If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (Not EnforceDelete) Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+            If objMethodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (Not EnforceDelete) Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             If objMethodResult.Result <> IMethodResult.MethodResultStatus.Success Then Return objMethodResult
 
             objMethodResult = DeleteRecordOK(value, True)

@@ -675,7 +675,7 @@ Public Class Vendor
             ' A DeletedDate earlier than the server date marks the record as already soft-deleted.
             ' Unless EnforceDelete is set, that counts as success and nothing else runs, including
             ' children, audit and broadcast.
-            If Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+            If methodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
             If methodResult.Result <> IMethodResult.MethodResultStatus.Success Then

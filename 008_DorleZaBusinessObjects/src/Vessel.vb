@@ -618,7 +618,7 @@ Public Class Vessel
             Dim returnResult As IMethodResult = OpenRecord(value)
             ' A record whose DeletedDate is earlier than server time is reported as deleted
             ' without further work, unless EnforceDelete is set.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+            If returnResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             End If
             If returnResult.Result <> IMethodResult.MethodResultStatus.Successful Then Return returnResult

@@ -888,7 +888,7 @@ Public Class VisibleCharacteristic
 
                     'Check and return the result of the open, if we discover record has been deleted.
                     'Note that check is done against System validated SerDate so that EnforceDelete can be used without errors.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If methodResult.Result = IMethodResult.MethodResultStatus.OK AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK)
                     End If
 

@@ -753,7 +753,7 @@ Imports Torvovia.Interfaces
             'Check if Id has been specified
             rslt = OpenRecord(value)
 
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
+            If rslt.Result = IMethodResult.MethodResultStatus.SUCCESS AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
 
             'Check if record has been opened OK
             If rslt.Result <> IMethodResult.MethodResultStatus.SUCCESS Then Return rslt

@@ -866,7 +866,7 @@ Public Class WriteOffPack
           ' A record whose DeletedDate is earlier than the server's current date counts as
           ' already deleted. Success comes back with nothing written unless EnforceDelete is
           ' set. The comparison uses the server's date, not the local clock.
-          If Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
+          If MR.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
             Return (New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success))
           End If
           If MR.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Return (MR)

@@ -844,7 +844,7 @@ Public Class PaymentPoolVariety
                     ' Check if any lookup tables outside the friendly database have links to this record before it can be deleted.
                     lngReturn = OpenRecord(value)
                     ' Test if this has been archived
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+                    If lngReturn.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                         ' A record whose DeletedDate is earlier than the server date counts as
                         ' already archived. It is reported as success without removing the row,
                         ' unless EnforceDelete is set.

@@ -898,7 +898,7 @@ Public Class PackrunProcessingType : Inherits BaseBusinessClass
             ' A record whose DeletedDate is already before the server's date is treated as
             ' deleted. The call reports success without doing anything unless EnforceDelete is
             ' set.
-            If Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.SystemSuccess)
+            If mr.Result = IMethodResult.MethodResultStatus.SystemSuccess AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.SystemSuccess)
 
             If mr.Result <> IMethodResult.MethodResultStatus.SystemSuccess Then Return mr
             ' *** Check if record can be deleted.

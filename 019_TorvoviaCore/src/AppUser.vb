@@ -936,7 +936,7 @@ Partial Public Class AppUser
                     ' A deleted date already in the past means the record is already
                     ' soft-deleted, so without EnforceDelete the call succeeds and does
                     ' nothing.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (Not Me.EnforceDelete) Then
+                    If returnResult.Result = MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And (Not Me.EnforceDelete) Then
                         Return New MethodResult(MethodResultStatus.Successful)
                     End If
 

@@ -674,7 +674,7 @@ Partial Public Class AppUserGroup
                     ' A record whose DeletedDate is already before the server date counts as
                     ' deleted. It returns Success without repeating the delete unless
                     ' EnforceDelete is set.
-                    If Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
                     If result.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return result

@@ -498,7 +498,7 @@ Private Const LIST_SQL_ORDER_BY As String = " ORDER BY AuditActionName"
                     result = Me.OpenRecord(value)
                     ' Compared against the server date, not the local clock. A record already
                     ' soft-deleted returns Ok without a second delete unless EnforceDelete is set.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+                    If result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Ok AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                         'Already deleted
                         Return New MethodResult(IMethodResult.MethodResultStatus.Ok)
                     End If

@@ -546,7 +546,7 @@ Partial Public Class CriteriaMethod
             ' A record whose DeletedDate is earlier than the server's current date is treated as
             ' already deleted. The call returns Success without deleting anything unless
             ' EnforceDelete is set.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+            If res.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
             If Not res.Result = IMethodResult.MethodResultStatus.Success Then Return res
 

@@ -844,9 +844,9 @@ Partial Public Class DeliveryFormat
                     Dim mr As IMethodResult = OpenRecord(value)
 
                     ' Returns success with no further work when DeletedDate is earlier than
-                    ' the server date and EnforceDelete is False. This test runs before the
-                    ' result of OpenRecord is checked.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    ' the server date and EnforceDelete is False. This test runs only after
+                    ' OpenRecord succeeded.
+                    If mr.Result = IMethodResult.MethodResultStatus.DatabaseSuccess AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.DatabaseSuccess)
                     End If
 

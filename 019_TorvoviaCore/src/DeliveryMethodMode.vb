@@ -530,8 +530,8 @@ Public Class DeliveryMethodMode
 
                         ' A record whose DeletedDate already lies before the server date counts as
                         ' deleted and returns Success unless EnforceDelete is set. This test runs
-                        ' before the OpenRecord result is checked.
-                        If (Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction)) And (Me.EnforceDelete = False) Then
+                        ' only after OpenRecord succeeded.
+                        If oResult.Result() = IMethodResult.MethodResultStatus.Success AndAlso (Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction)) And (Me.EnforceDelete = False) Then
                             Return (New MethodResult(IMethodResult.MethodResultStatus.Success))
                         ElseIf oResult.Result() <> IMethodResult.MethodResultStatus.Success Then
                             Return (oResult)

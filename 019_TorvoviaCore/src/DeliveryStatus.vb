@@ -696,7 +696,7 @@ Partial Public Class DeliveryStatus
 			mr = Me.OpenRecord(value)
 
 			' If record has already been deleted then return.
-			If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+			If mr.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
 				Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 			End If
 

@@ -993,7 +993,7 @@ Partial Public Class EmailBacklog
         Try
 
             manMethodResult = Me.OpenRecord(value)
-            If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not Me.EnforceDelete Then
+            If manMethodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not Me.EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             Else
                 If manMethodResult.Result <> IMethodResult.MethodResultStatus.Success Then

@@ -649,7 +649,7 @@ Private Const LIST_SQL_ORDER_BY As String = " ORDER BY EmailBacklogId"
             ' A DeletedDate earlier than the server date counts as already deleted, and the call
             ' returns OK without running the delete unless EnforceDelete is set. The server date
             ' is used, so the local clock plays no part.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+            If mr.Result = IMethodResult.MethodResultStatus.OK AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.OK)
             End If
 

@@ -653,8 +653,8 @@ Partial Public Class FilterDataType
             Dim results As IMethodResult = OpenRecord(value)
             ' A DeletedDate earlier than the server's date counts as already deleted. The call
             ' then returns NoError without deleting again, unless EnforceDelete is set. This
-            ' date test runs before the result of OpenRecord is checked.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            ' date test runs only after OpenRecord succeeded.
+            If results.Result = IMethodResult.MethodResultStatus.NoError AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 results = New MethodResult(IMethodResult.MethodResultStatus.NoError)
                 Return results
             End If

@@ -769,7 +769,7 @@ Partial Public Class FilterOperator
                     ' If a record has a delete date earlier then now and EnforceDelete = False
                     ' Then the record is just returned as 'Passed'.  
                     ' i.e. a deleted record does not delete again, yet does not fail either.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If dResult.Result = IMethodResult.MethodResultStatus.Pass AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
                     End If
                     If Not dResult.Result = IMethodResult.MethodResultStatus.Pass Then

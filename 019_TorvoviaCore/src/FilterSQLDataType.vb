@@ -646,8 +646,8 @@ Partial Public Class FilterSQLDataType
         Dim result As IMethodResult = OpenRecord(value)
         ' A record whose DeletedDate is before the server date counts as already deleted. Unless
         ' EnforceDelete is set, success is returned without deleting it again or auditing. This
-        ' test runs before the OpenRecord result is checked.
-        If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+        ' test runs only after OpenRecord succeeded.
+        If result.Result = IMethodResult.MethodResultStatus.SUCCESS AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
           Return New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
         End If
         If result.Result <> IMethodResult.MethodResultStatus.SUCCESS Then

@@ -737,8 +737,8 @@ Partial Public Class InstallRequirement
 
 			' If the record was soft-deleted before the current server date, the method returns
 			' success and does nothing more, unless EnforceDelete is set. Because And does not
-			' short-circuit, GetServerDate is always called.
-			If Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+			' short-circuit, GetServerDate is called whenever the open succeeded.
+			If Result.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 			If Not Result.Result = IMethodResult.MethodResultStatus.Success Then Return Result
 
 			' The local path always passes True for ignoreWarnings here, so only an error message

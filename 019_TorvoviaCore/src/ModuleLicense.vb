@@ -605,9 +605,9 @@ Public Class ModuleLicense
         Try
           Dim DeleteResult As IMethodResult = OpenRecord(value)
           ' A record whose DeletedDate is already before the server date counts as deleted and
-          ' returns OK, unless EnforceDelete is set. This test runs before the open result is
-          ' checked.
-          If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.eOK)
+          ' returns OK, unless EnforceDelete is set. This test runs only after the open has
+          ' succeeded.
+          If DeleteResult.Result = IMethodResult.MethodResultStatus.eOK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.eOK)
           If DeleteResult.Result <> IMethodResult.MethodResultStatus.eOK Then
             Return DeleteResult
           End If

@@ -555,7 +555,7 @@ Partial Public Class ObjectSecurityGroup
             ' Compared with the server's date, not the local clock. A DeletedDate already in
             ' the past makes the call report Ok without touching children, unless
             ' EnforceDelete is set.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+            If myResult.Result = IMethodResult.MethodResultStatus.Ok AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                 'Already deleted
                 Return New MethodResult(IMethodResult.MethodResultStatus.Ok)
             End If

@@ -659,7 +659,7 @@ Partial Public Class OutputSubscriptionDataFormat
           methodResult = OpenRecord(value)
 
           ' has the record already been deleted
-          If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) _
+          If methodResult.Result = Interfaces.IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) _
               And Not EnforceDelete Then
             Return New MethodResult(Interfaces.IMethodResult.MethodResultStatus.OK)
           End If

@@ -711,7 +711,7 @@ Partial Public Class PurgeTable
             ' DeletedDate is compared with the server's date, not the local clock. An entry
             ' whose DeletedDate is already past is treated as done: without EnforceDelete the
             ' call returns Valid and nothing is deleted.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If result.Result = IMethodResult.MethodResultStatus.Valid AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Valid)
             End If
             If result.Result <> IMethodResult.MethodResultStatus.Valid Then

@@ -511,7 +511,7 @@ Partial Public Class PurgeTableType
                     ' deleted, so the call reports success without touching the database
                     ' unless EnforceDelete is set. Server time is used so client clock drift
                     ' cannot change the result.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
+                    If rslt.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     If rslt.Result <> IMethodResult.MethodResultStatus.Successful Then Return rslt
                     ' Local delete checks run only after OpenRecord has succeeded.
                     rslt = DeleteRecordOK(value, True)

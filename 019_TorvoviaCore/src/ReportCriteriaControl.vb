@@ -767,7 +767,7 @@ Partial Public Class ReportCriteriaControl
 
     Try
       Dim myMethodResult = Me.OpenRecord(value)
-      If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
+      If myMethodResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
       If myMethodResult.Result <> IMethodResult.MethodResultStatus.Successful Then Return myMethodResult
 
       ' Passed True, so warnings never block the delete here; only errors stop it.

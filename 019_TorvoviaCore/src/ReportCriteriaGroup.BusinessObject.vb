@@ -555,7 +555,7 @@ Partial Public Class ReportCriteriaGroup
                     mr = OpenRecord(value)
                     ' A record whose DeletedDate is already earlier than the server date counts as
                     ' deleted and returns success, unless EnforceDelete is set.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If mr.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     If mr.Result <> IMethodResult.MethodResultStatus.Success Then Return mr

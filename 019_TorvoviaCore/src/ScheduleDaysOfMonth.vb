@@ -532,7 +532,7 @@ Partial Public Class ScheduleDaysOfMonth
                     ret = OpenRecord(value)
                     ' If the record's DeletedDate is earlier than the server date, this returns
                     ' FAIL_OK without running the delete command, unless EnforceDelete is set.
-                    If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
+                    If ret.Result = IMethodResult.MethodResultStatus.FAIL_OK AndAlso (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.FAIL_OK)
                     End If
                     If ret.Result <> IMethodResult.MethodResultStatus.FAIL_OK Then Return ret

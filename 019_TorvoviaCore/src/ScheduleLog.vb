@@ -1039,7 +1039,7 @@ Partial Public Class ScheduleLog
       ' Unless EnforceDelete is set, success is returned without deleting whenever DeletedDate
       ' is earlier than the server's current date. This test uses the values from the OpenRecord
       ' call just made.
-      If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+      If res.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Success)
       If res.Result <> IMethodResult.MethodResultStatus.Success Then Return res
 
       'Check if is OK to delete

@@ -496,8 +496,8 @@ Public Partial Class ScheduleLogImportance
           mr = Me.OpenRecord(value)
           ' A record whose DeletedDate is before the server date is treated as already deleted.
           ' Success is returned with no further work unless EnforceDelete is set, and this check
-          ' runs before the open result is examined.
-          If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(ResultStatus.Successful)
+          ' runs only after the open succeeded.
+          If mr.Result = ResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(ResultStatus.Successful)
           If mr.Result <> ResultStatus.Successful Then Return mr
           ' Passes ignoreWarnings True, so only errors can stop the delete here, whatever the
           ' caller passed.

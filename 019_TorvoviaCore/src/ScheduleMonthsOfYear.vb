@@ -758,7 +758,7 @@ End Function
                     ' A record whose DeletedDate is already earlier than the server date is
                     ' treated as already deleted. Unless EnforceDelete is set, the call returns
                     ' Success and nothing further is run.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+                    If mr.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     If mr.Result <> IMethodResult.MethodResultStatus.Success Then

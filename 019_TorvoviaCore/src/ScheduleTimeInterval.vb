@@ -804,7 +804,7 @@ Partial Public Class ScheduleTimeInterval
 					' A record whose DeletedDate is earlier than the database server's current
 					' date counts as already deleted. Unless EnforceDelete is set, the call
 					' then returns Success without touching the database.
-					If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
+					If retResult.Result = IMethodResult.MethodResultStatus.Success AndAlso (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
 						Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 					End If
 

@@ -814,7 +814,7 @@ Partial Public Class ScheduleTimeUnit
                         ' A record whose DeletedDate is earlier than the server date counts as
                         ' already deleted and reports success without running any SQL, unless
                         ' EnforceDelete is set.
-                        If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
+                        If methodResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                         If methodResult.Result <> IMethodResult.MethodResultStatus.Successful Then Return methodResult
                         'Use the following method for other cross server checks such as uniqueness which
                         'goes directly to the database - checks which do not require an app server context

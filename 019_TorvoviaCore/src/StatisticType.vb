@@ -656,10 +656,9 @@ Partial Public Class StatisticType
             result = OpenRecord(value)
             'Delete the record only if not deleted already.  Else return Success
             'DeletedDate will be < Now.Date for deleted records.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
-            ' The open result is checked only after the already-deleted test above.
             If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
             'Check if the record can be deleted.  Some objects are blocked from deletion.
             result = DeleteRecordOK(value, True)

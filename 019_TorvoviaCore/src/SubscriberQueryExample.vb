@@ -616,7 +616,7 @@ Partial Public Class SubscriberQueryExample
 
           'Is the record previously deleted
 
-          If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(MethodResultStatus.Successful)
+          If deleteResult.Result = MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(MethodResultStatus.Successful)
           If deleteResult.Result <> MethodResultStatus.Successful Then Return deleteResult
 
           'Check if the deletion of this record is OK

@@ -648,7 +648,7 @@ Partial Public Class Subscription
                         ' current time counts as deleted. Unless EnforceDelete is set, this
                         ' returns Success at once and leaves the children and the audit
                         ' untouched, so a repeat delete does nothing.
-                        If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                        If result.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                         End If
                         If result.Result <> IMethodResult.MethodResultStatus.Success Then

@@ -559,7 +559,7 @@ Partial Public Class SubscriptionType
         Try
           result = OpenRecord(value)
           'If cannot unDelete records and this record is already flagged as deleted - return
-          If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+          If result.Result = IMethodResult.MethodResultStatus.SUCCESS AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
             Return New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
           End If
 

@@ -478,7 +478,7 @@ Partial Public Class Pack
           Dim LSK As New Pallet(mSysArgs)
           If Not LSK.UnPalletisePack(p.PalletId, p.ID, errmsg, False, Nothing, "", False, DorleZaConstants.TransTypeIndex.Repack_Pallet, True, False) Then
             errmsg = "Failed to unpalletise " & errmsg
-            Return False
+            Throw New Exception(errmsg)
           End If
         End If
 
@@ -602,7 +602,7 @@ Partial Public Class Pack
           ' Repack_Pallet.
           If Not l.UnPalletisePack(p.PalletId, PackId, errmsg, False, Nothing, "", False, DorleZaConstants.TransTypeIndex.Write_Off_Unpalletise, True, False) Then
             errmsg = "Failed to unpalletise " & errmsg
-            Return False
+            Throw New Exception(errmsg)
           End If
         End If
 

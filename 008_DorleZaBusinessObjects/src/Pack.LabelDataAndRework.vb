@@ -201,7 +201,7 @@ Partial Public Class Pack
           If Not oPackId.PalletId = -1 Then
             If Not plObj.UnPalletisePack(oPackId.PalletId, nPackId, errmsg, False, , , , DorleZaConstants.TransTypeIndex.ExportLabelMissing, True, False) Then
               errmsg = "Failed to unpalletise " + errmsg
-              Return False
+              Throw New Exception(errmsg)
             End If
           End If
         End If
@@ -598,7 +598,7 @@ Partial Public Class Pack
           ' not checked. One held pallet stops the whole batch.
           If Pallet.IsOnHold(oPackId.PalletId, PalletIndicatorType.HoldTypes.HoldRework) Then
             errmsg = String.Format("Pallet {0} is on hold, pallet indicator type must be removed to continue.", oPackId.Pallet.LookupField)
-            Return False
+            Throw New Exception(errmsg)
           End If
 
         End If

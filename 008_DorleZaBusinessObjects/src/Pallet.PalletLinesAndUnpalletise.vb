@@ -290,7 +290,7 @@ Partial Public Class Pallet
 
             If result.Result <> IMethodResult.MethodResultStatus.Success Then
                 errmsg = "Could not find pack record where Id = " & nPackId & ". " & result.ErrorMessage
-                Return False
+                Throw New Exception(errmsg)
             End If
 
             If checkRunCompleted Then
@@ -300,7 +300,7 @@ Partial Public Class Pallet
                     If packToUnpalletise.PackJob.Packrun.PackrunStatusId = 2 Then
                         ' Completed.
                         errmsg = "Packrun is completed and pack cannot be unpalletised. Re-open packrun first"
-                        Return False
+                        Throw New Exception(errmsg)
                     End If
                 End If
             End If
@@ -310,7 +310,7 @@ Partial Public Class Pallet
 
             If result.Result <> IMethodResult.MethodResultStatus.Success Then
                 errmsg = String.Format("Error opening pallet record: {0}", result.ErrorMessage)
-                Return False
+                Throw New Exception(errmsg)
             End If
 
             ' Which checks apply depends on whether pallets are created in packed status. In that
@@ -394,7 +394,7 @@ Partial Public Class Pallet
                 result = ReceiptPalletInventoryAdjustment(palletRec, True, burst, myDbTransaction)
                 If result.Result <> IMethodResult.MethodResultStatus.Success Then
                     errmsg = String.Format("Error updating inventory: {0}", result.ErrorMessage)
-                    Return False
+                    Throw New Exception(errmsg)
                 End If
             End If
 
@@ -472,7 +472,7 @@ Partial Public Class Pallet
 
             If result.Result <> IMethodResult.MethodResultStatus.Success Then
                 errmsg = String.Format("Error opening pallet record: {0}", result.ErrorMessage)
-                Return False
+                Throw New Exception(errmsg)
             End If
 
             ' Unlike UnPalletisePack, any hold blocks the removal here unless
@@ -496,7 +496,7 @@ Partial Public Class Pallet
                         If packToUnpalletise.PackJob.Packrun.PackrunStatusId = 2 Then
                             ' Completed.
                             errmsg = "Packrun is completed and pack cannot be unpalletised. Re-open packrun first"
-                            Return False
+                            Throw New Exception(errmsg)
                         End If
                     End If
                 End If
@@ -573,7 +573,7 @@ Partial Public Class Pallet
                 result = ReceiptPalletInventoryAdjustment(palletRec, True, transPackRemoved, myDbTransaction)
                 If result.Result <> IMethodResult.MethodResultStatus.Success Then
                     errmsg = String.Format("Error updating inventory: {0}", result.ErrorMessage)
-                    Return False
+                    Throw New Exception(errmsg)
                 End If
             End If
 

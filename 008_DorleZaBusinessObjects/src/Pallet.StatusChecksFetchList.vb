@@ -442,6 +442,7 @@ HAVING
         ' without committing.
         Dim updateResult As IMethodResult = Despatch.UpdatePackagingSummary(sysArgs, fromDespatchId, True, palletIds.ToList, trans)
         If updateResult.Result <> IMethodResult.MethodResultStatus.Success Then
+          sysArgs.ObjectEvents.CacheDrop()
           Return New MethodResult(IMethodResult.MethodResultStatus.Failure, updateResult.ErrorMessage)
         End If
 
@@ -486,6 +487,7 @@ HAVING
 
         updateResult = Despatch.UpdatePackagingSummary(sysArgs, toDespatchId, False, palletIds.ToList, trans)
         If updateResult.Result <> IMethodResult.MethodResultStatus.Success Then
+          sysArgs.ObjectEvents.CacheDrop()
           Return New MethodResult(IMethodResult.MethodResultStatus.Failure, updateResult.ErrorMessage)
         End If
 

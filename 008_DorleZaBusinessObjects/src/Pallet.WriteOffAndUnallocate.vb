@@ -107,7 +107,7 @@ Partial Public Class Pallet
 				Dim palletUnPalletiseSuccess As Boolean = UnPalletisePacks(keyValuePair.Key, keyValuePair.Value, errmsg, False, trans, "", False, TransTypeIndex.TransferToPack, False, False, True, True)
 				If Not palletUnPalletiseSuccess Then
 					errmsg &= " Failed to unpalletise "
-					Return False
+					Throw New Exception(errmsg)
 				End If
 				Dim packWriteOffSuccess As Boolean = (New Pack(Me.mSysArgs, trans)).WriteOffPacks(reasonForLossId, writeOffValue, keyValuePair.Key, keyValuePair.Value, errmsg, trans)
 				If Not packWriteOffSuccess Then

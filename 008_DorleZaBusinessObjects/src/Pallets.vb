@@ -101,7 +101,7 @@ Partial Public Class Pallet : Inherits BaseBusinessClass : Implements IBulkTrans
 
 			If methresult.Result <> IMethodResult.MethodResultStatus.Success Then
 				errmsg = "Could not find pallet record"
-				Return False
+				Throw New Exception(errmsg)
 			End If
 			Dim isBin As Boolean = pallet.PalletType.IsBinPalletType
 			Dim furtherMaterialsReceived As Boolean = False
@@ -189,12 +189,12 @@ Partial Public Class Pallet : Inherits BaseBusinessClass : Implements IBulkTrans
 				Not skipStatusCheck AndAlso
 				Not palletStatii.Contains(pallet.PalletStatusId) Then
 				errmsg = palletStatusErrorMessage
-				Return False
+				Throw New Exception(errmsg)
 			End If
 
 			If pallet.IsOnHold(PalletIndicatorType.HoldTypes.Undefined) Then
 				errmsg = "Pallet is on hold, pallet indicator type must be removed to continue."
-				Return False
+				Throw New Exception(errmsg)
 			End If
 
 			Dim pp2pt As ProductToPalletType = Nothing
@@ -258,7 +258,7 @@ Partial Public Class Pallet : Inherits BaseBusinessClass : Implements IBulkTrans
 
 				If methresult.Result <> IMethodResult.MethodResultStatus.Success Then
 					errmsg = "Could not find pack record"
-					Return False
+					Throw New Exception(errmsg)
 				End If
 				If Not _productCache.ContainsKey(tmpPack.ProductId) Then
 					Dim prod = New Product(SysArgs, myDbTransaction)
@@ -297,18 +297,18 @@ Partial Public Class Pallet : Inherits BaseBusinessClass : Implements IBulkTrans
 
 				If Not skipStatusCheck AndAlso Not packstatii.Contains(tmpPack.PackStatusId) AndAlso overrideFullStatusValidation = False Then
 					errmsg = String.Format(packStatusErrorMessage, tmpPack.LookupField, DirectCast(tmpPack.PackStatusId, PackStatus.PackStatusIndex))
-					Return False
+					Throw New Exception(errmsg)
 				End If
 
 				If tmpPack.PalletId > 0 AndAlso IsOnHold(tmpPack.PalletId, PalletIndicatorType.HoldTypes.Undefined) Then
 					errmsg = $"Pallet {tmpPack.Pallet.LookupField} is on hold, pallet indicator type must be removed to continue."
-					Return False
+					Throw New Exception(errmsg)
 				End If
 
 				'Prevent moving packs between pallets with different statuses when simplified status tracking configured.
 				If Not isPartUndispatch AndAlso Application.SessionCache.PalletsCreatedInPackedStatus AndAlso Not skipStatusCheck AndAlso tmpPack.PalletId > 0 AndAlso Not overrideFullStatusValidation AndAlso tmpPack.GetPalletStatus() <> pallet.PalletStatusId Then
 					errmsg = "Source and destination pallet must share the same status. Unable to move pack."
-					Return False
+					Throw New Exception(errmsg)
 				End If
 
 				' *** Ensure that pack HandlingUnitTypes match ***
@@ -317,14 +317,14 @@ Partial Public Class Pallet : Inherits BaseBusinessClass : Implements IBulkTrans
 					_productCache(pack.ProductId).SetDbTransaction(myDbTransaction)
 					If _productCache(pallet.ProductId).GetHandlingUnitType() <> _productCache(pack.ProductId).GetHandlingUnitType() Then
 						errmsg = $"Cannot palletise pack. Pack handling unit type {_productCache(tmpPack.ProductId).HandlingUnitType.HandlingUnitTypeCode} does not match pallet handling unit type {_productCache(pallet.ProductId).HandlingUnitType.HandlingUnitTypeCode}."
-						Return False
+						Throw New Exception(errmsg)
 					End If
 				End If
 
 				' *** ENSURE THAT PACK FACILITY MATCHES PALLET FACILITY ***
 				If overrideFacilityValidation = False AndAlso Not skipStatusCheck AndAlso tmpPack.FacilityId <> pallet.FacilityId Then
 					errmsg = "Pack facility must match facility of destination pallet"
-					Return False
+					Throw New Exception(errmsg)
 				End If
 
 				' Only packs whose PalletId is -1 and whose pack job's packrun has status 2
@@ -335,7 +335,7 @@ Partial Public Class Pallet : Inherits BaseBusinessClass : Implements IBulkTrans
 				Not isPartTip Then
 
 					errmsg = "Packrun is completed and pack cannot be palletised. Re-open packrun first"
-					Return False
+					Throw New Exception(errmsg)
 				End If
 
 				If Not skipQuantityValidation AndAlso Not skipStatusCheck Then
@@ -355,14 +355,14 @@ Partial Public Class Pallet : Inherits BaseBusinessClass : Implements IBulkTrans
 									AsEnumerable().Select(Function(dr) dr.NzStr("ProductCode")).FirstOrDefault
 
 						errmsg = $"Product ({productCode}) cannot be palletised. Please set up the correct Product to Pallet Type " & errmsg
-						Return False
+						Throw New Exception(errmsg)
 					End If
 				End If
 
 				' *** ENSURE PACK IS NOT ALREADY ON PALLET ***
 				If tmpPack.PalletId = CInt(pallet.ID) Then
 					errmsg = "Cannot add Pack: Pack is already on this Pallet"
-					Return False
+					Throw New Exception(errmsg)
 				End If
 
 				' Packs already on another pallet are grouped by source pallet. They are taken
@@ -423,7 +423,7 @@ Partial Public Class Pallet : Inherits BaseBusinessClass : Implements IBulkTrans
 				If UnPalletisePacks(packdict.Key, packdict.Value, errmsg, False, myDbTransaction, "", transferForReceiptPallet,
 									packagingMaterialTransType, overridePackedStatusValidation, overrideInstoreStatusValidation, isPartDispatch, False) = False Then
 					errmsg = $"Failed to unpalletise {errmsg}"
-					Return False
+					Throw New Exception(errmsg)
 				End If
 			Next
 
@@ -436,7 +436,7 @@ Partial Public Class Pallet : Inherits BaseBusinessClass : Implements IBulkTrans
 				methresult = ReceiptPalletInventoryAdjustment(pallet, False, firstPack, myDbTransaction)
 				If methresult.Result <> IMethodResult.MethodResultStatus.Success Then
 					errmsg = $"Error updating inventory: {methresult.ErrorMessage}"
-					Return False
+					Throw New Exception(errmsg)
 				End If
 			End If
 

@@ -1079,7 +1079,7 @@ Partial Public Class CreditNote
 
 				nReturnValue = New MethodResult
 				If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, nReturnValue.ErrorMessage) Then
-					If broadCastEvents Then BroadCast(IObjectEvents.zalbeRexAction.Delete, ID)
+					If broadCastEvents Then BroadCast(IObjectEvents.zalbeRexAction.Delete, value)
 					nReturnValue.Result = IMethodResult.MethodResultStatus.Successful
 				Else
 					nReturnValue.Result = IMethodResult.MethodResultStatus.DataAccessException
@@ -1095,7 +1095,7 @@ Partial Public Class CreditNote
 					' A note whose DeletedDate is earlier than the server date is treated as
 					' already deleted, and success returns with nothing done, unless
 					' EnforceDelete is set.
-					If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+					If nReturnValue.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
 						Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 					End If
 					If Not nReturnValue.Result = IMethodResult.MethodResultStatus.Successful Then Return nReturnValue

@@ -491,9 +491,13 @@ Public Class DowntimeReasonToLabourRole
             Dim checkedValue As Integer = CInt(checkedValues(intCtr))
             With filterArgs
                 .ClearFilterParameters()
+                .DowntimeReasonId("=") = UserId
+                .LabourRoleId("=") = checkedValue
             End With
             If RecordExists(filterArgs) = False Then 'Add this record
                 Me.AddNew()
+                Me.DowntimeReasonId = UserId
+                Me.LabourRoleId = checkedValue
                 Dim sr As IMethodResult = Me.SaveRecord(False)
                 If sr.Result <> IMethodResult.MethodResultStatus.Success Then
                     Return sr
@@ -505,6 +509,8 @@ Public Class DowntimeReasonToLabourRole
             Dim uncheckedValue As Integer = CInt(UnCheckedValues(intCtr))
             With filterArgs
                 .ClearFilterParameters()
+                .DowntimeReasonId("=") = UserId
+                .LabourRoleId("=") = uncheckedValue
             End With
             If RecordExists(filterArgs) = True Then 'delete this record
                 Me.EnforceDelete = True
@@ -665,7 +671,7 @@ Public Class DowntimeReasonToLabourRole
             ' A DeletedDate earlier than the database server's current date counts as already
             ' deleted. Success is then returned with no further work unless EnforceDelete is set.
             ' Server time is used, not the local clock.
-            If Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
+            If rslt.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
                 Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
             

@@ -466,6 +466,7 @@ Public Class EdiReportingUnit
 
             For Each checkSelect As Integer In unCheckedValues
                 .ClearFilterParameters()
+                .Id("=") = checkSelect
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim myResult As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -667,10 +668,9 @@ Public Class EdiReportingUnit
             Dim deleteMethodResult As IMethodResult = OpenRecord(value)
             ' A record whose DeletedDate is already before the server date is treated as done and
             ' returns Success without running the delete, unless EnforceDelete is set.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not (EnforceDelete) Then
+            If deleteMethodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not (EnforceDelete) Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
-            ' The open result is checked only after the deleted-date test above.
             If deleteMethodResult.Result <> IMethodResult.MethodResultStatus.Success Then Return deleteMethodResult
 
             deleteMethodResult = DeleteRecordOK(value, True)

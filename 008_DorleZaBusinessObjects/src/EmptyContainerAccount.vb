@@ -757,7 +757,7 @@ Public Class EmptyContainerAccount
                     'Attempt to open record and ensure record exists (&& we have a concurrency stamp to compare against)
                     Dim oResult As IMethodResult
                     oResult = OpenRecord(value)
-                    If mSysArgs.GetServerDate(mDbTransaction) > DeletedDate And Not EnforceDelete Then
+                    If oResult.Result = IMethodResult.MethodResultStatus.Success AndAlso mSysArgs.GetServerDate(mDbTransaction) > DeletedDate And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     If oResult.Result <> IMethodResult.MethodResultStatus.Success Then Return oResult
@@ -1261,6 +1261,7 @@ Public Class EmptyContainerAccount
     Public Function FetchListForComboControlByDeletedDate(value As Date, includeNA As Boolean) As DataTable
         Dim filterArgs As New EmptyContainerAccount.FilterArguments
         With filterArgs
+            .DeletedDate(">=") = value
             If includeNA = False Then
                 'Set operator to > which will exclude any N/A or blank records from output 
                 .Id(">") = 0

@@ -689,6 +689,7 @@ Public Class EmptyContainerType
                 Dim thisId As Integer = CInt(checkedValues(i))
 
                 .ClearFilterParameters()
+                .Id = thisId
 
                 'check if the record with the particular child and parent id exists
                 'if not, create a new record
@@ -1009,7 +1010,7 @@ Public Class EmptyContainerType
             ' check that record exits, return failed method result if not
             Dim mr As IMethodResult = OpenRecord(value)
             'If record has already been soft deleted - do nothing
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
+            If mr.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
             If mr.Result <> IMethodResult.MethodResultStatus.Successful Then
                 Return mr

@@ -694,11 +694,11 @@ Public Class EntityAddressExchangeMaterial
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         Dim result As New List(Of IValidateRecordResult)
 
-        If EntityAddressId = 0 Then
+        If EntityAddressId = 0 OrElse EntityAddressId = -1 Then
             result.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Entity Address must be specified."))
         End If
 
-        If PackagingMaterialId = 0 Then
+        If PackagingMaterialId = 0 OrElse PackagingMaterialId = -1 Then
             result.Add(New ValidateRecordResult("PackagingMaterialId", "Packaging Material must be specified."))
         End If
 
@@ -794,7 +794,7 @@ Public Class EntityAddressExchangeMaterial
                     deleteResult = OpenRecord(value)
                     ' Returns Success without deleting when the stored DeletedDate is before the
                     ' server date and EnforceDelete is off.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If deleteResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     If deleteResult.Result <> IMethodResult.MethodResultStatus.Success Then

@@ -914,6 +914,7 @@ Public Class EntityCommunication
                     For i As Integer = 0 To checkedValues.Length - 1 'Add the newly checked data values
                         iValue = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = iValue
                         If Not RecordExists(filter) Then
                             AddNew()
                             'We proceed to call saveRecord (without broadcasting events) for this record
@@ -1204,8 +1205,8 @@ Public Class EntityCommunication
                     ' A record whose DeletedDate is earlier than the server date is taken as
                     ' already deleted, and OK is returned with nothing written, unless
                     ' EnforceDelete is set. And does not short-circuit, so the server date is
-                    ' fetched in every case.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    ' fetched whenever the open succeeded.
+                    If mr.Result = IMethodResult.MethodResultStatus.OK AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.OK)
                     End If
 

@@ -442,8 +442,12 @@ End Function
                     For i As Integer = 0 To checkedValues.Length - 1
                         iIn = checkedValues(i)
                         .ClearFilterParameters()
+                        .FacilityId("=") = iOut
+                        .AppUserId("=") = iIn
                         If Not RecordExists(filter) Then
                             AddNew()
+                            FacilityId = iOut
+                            AppUserId = iIn
                             Dim saveresult As IMethodResult = SaveRecord(False)
                             If saveresult.Result <> IMethodResult.MethodResultStatus.Successful Then
                                 Return saveresult
@@ -606,7 +610,7 @@ SaveRecordDbCommandCreateAddParameters(myDb, myDbCommand, bIsInsert)
                     stepResult = Me.OpenRecord(value)
 
                     'Check if the previously deleted record being deleted after days specified in server control panel 
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+                    If stepResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
 

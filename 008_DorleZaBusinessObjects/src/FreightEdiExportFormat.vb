@@ -611,6 +611,7 @@
 			For index = 0 To checkedValues.Length - 1
                 Dim v As Integer = CType(checkedValues(index), Integer)
                 .ClearFilterParameters()
+                .Id("=") = v
                 If Me.RecordExists(f) Then Continue For
 
                 AddNew()
@@ -805,10 +806,10 @@
 
 		Try
 			Dim methodResult As Torvovia.Interfaces.IMethodResult = Me.OpenRecord(value)
-            ' This test comes before the open result is checked. A DeletedDate earlier than the
+            ' This test runs only after the open succeeded. A DeletedDate earlier than the
             ' server's date makes the call return Completed without deleting anything, unless
             ' EnforceDelete is set.
-            If (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
+            If methodResult.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Completed AndAlso (Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then
                 Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Completed)
             End If
 			If methodResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Completed Then
@@ -842,7 +843,7 @@
             End If
 			Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Completed)
 		Catch ex As Exception
-			' A SQL exception with this error code is reported through the foreign-key constraint
+			' A SQL exception with this error number is reported through the foreign-key constraint
 			' message. Any other exception gets the generic delete error.
 			If TypeOf (ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
 				Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)

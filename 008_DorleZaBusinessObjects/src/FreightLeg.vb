@@ -860,9 +860,9 @@ Public Class FreightLeg
                 Return ExecuteScalar(Of Integer)(mSysArgs.Db, cmd, 0) + 1
             End Using
         Catch ex As Exception
-            ' Any failure, including a lost connection, yields 1 instead of an exception.
-            ' Callers cannot tell this apart from a despatch with no legs.
-            Return 1
+            ' Any failure, including a lost connection, yields 0 instead of an exception.
+            ' 0 is never a valid leg number and ValidateRecord rejects it, so the leg is not saved.
+            Return 0
         End Try
 
     End Function
@@ -1376,7 +1376,7 @@ Public Class FreightLeg
             ret = OpenRecord(value)
 
             ' Do not delete if record should be kept for historical purposes and enforceDelete is false
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If ret.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
 

@@ -855,7 +855,7 @@ Public Class FreightLegTemplate
                     Dim iMeth As IMethodResult
                     iMeth = Me.OpenRecord(value)
                     ' Test if this record can be deleted without the Enforce Delete argument  
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+                    If iMeth.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful) ' Do nothing record was already marked as deleted  
                     End If
 
@@ -1080,7 +1080,7 @@ Public Class FreightLegTemplate
         Dim iSQLFetch As String = "SELECT [dbo].[FreightLegTemplate].FreightLegTemplateSetId AS [Set] FROM [dbo].[FreightLegTemplate]"
         Dim iSQLWhere As String = ""
         Dim iSQLGroupBy As String = String.Empty
-        Dim iSQLOrderBy As String = "[dbo].[FreightLegTemplate] DESC"
+        Dim iSQLOrderBy As String = " ORDER BY [dbo].[FreightLegTemplate].FreightLegTemplateSetId DESC"
         Return FetchList(iFilter, iSQLFetch, iSQLGroupBy, iSQLOrderBy, iSQLWhere)
     End Function
 

@@ -571,8 +571,12 @@ Imports Torvovia.Interfaces
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim intChildId As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .FreshPlatformReportFilterTypeId = intParentId
+                        .FreshPlatformAttributeTypeId = intChildId
                         If Not Me.RecordExists(filterArgs) Then
                             Me.AddNew()
+                            Me.FreshPlatformReportFilterTypeId = intParentId
+                            Me.FreshPlatformAttributeTypeId = intChildId
                             Dim result = Me.SaveRecord(False)
                             If result.Result <> IMethodResult.MethodResultStatus.Success Then
                                 Return result
@@ -583,7 +587,8 @@ Imports Torvovia.Interfaces
                     For j As Integer = 0 To unCheckedValues.Length - 1
                         Dim intChildId As Integer = CInt(unCheckedValues(j))
                         .ClearFilterParameters()
-                        .Id = intChildId
+                        .FreshPlatformReportFilterTypeId = intParentId
+                        .FreshPlatformAttributeTypeId = intChildId
                         If Me.RecordExists(filterArgs) Then
                             ' EnforceDelete is set on this object and stays set after the
                             ' loop, so later deletes through this object also see it.
@@ -804,7 +809,7 @@ Imports Torvovia.Interfaces
                     ' A record whose DeletedDate is earlier than the server date counts as
                     ' already deleted. Without EnforceDelete the call then succeeds with no
                     ' further work. The comparison uses the server clock, not the local one.
-                    If Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
+                    If deleteResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

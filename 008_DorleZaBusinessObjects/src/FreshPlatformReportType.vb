@@ -419,6 +419,7 @@ Public Class FreshPlatformReportType
             For i As Integer = 0 To checkedValues.Length - 1
                 Id = CInt(checkedValues(i))
                 .ClearFilterParameters()
+                .Id("=") = Id
                 If Not RecordExists(FilterArguments) Then
                     Me.AddNew()
                     Dim result = Me.SaveRecord(False)
@@ -553,7 +554,7 @@ Public Class FreshPlatformReportType
             Case ISystemArguments.ClientTypeIndex.Wcf, ISystemArguments.ClientTypeIndex.ClientLoopback
                 Dim methodResult As IMethodResult = New MethodResult()
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, methodResult.ErrorMessage) Then
-                    If broadCastEvents Then BroadCast(IObjectEvents.zalbeRexAction.ObjectDeleted, Me.ID)
+                    If broadCastEvents Then BroadCast(IObjectEvents.zalbeRexAction.ObjectDeleted, value)
                     methodResult.Result = IMethodResult.MethodResultStatus.Successful
                 Else
                     methodResult.Result = IMethodResult.MethodResultStatus.Failed
@@ -566,7 +567,7 @@ Public Class FreshPlatformReportType
             ' A record whose DeletedDate is earlier than the server date counts as already
             ' deleted. The call then returns Successful without touching the table unless
             ' EnforceDelete is set.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
+            If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
             If result.Result <> IMethodResult.MethodResultStatus.Successful Then Return result
             ' The local delete always passes True for ignoreWarnings, so only errors from
             ' DeleteRecordOK can stop it.

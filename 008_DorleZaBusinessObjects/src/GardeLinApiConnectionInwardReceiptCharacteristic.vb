@@ -912,7 +912,7 @@ Public Class GardeLinApiConnectionInwardReceiptCharacteristic
                     ' When DeletedDate is earlier than the server date and EnforceDelete is
                     ' off, the record is treated as already deleted. Success is returned
                     ' without running the delete.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+                    If methResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
                     If methResult.Result <> IMethodResult.MethodResultStatus.Successful Then Return methResult
@@ -1420,8 +1420,8 @@ Public Class GardeLinApiConnectionInwardReceiptCharacteristic
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         Dim errors As New List(Of IValidateRecordResult)
 
-        ' Only 0 is rejected here. Id fields left at their column default pass this check.
-        If Me.UniqueParentId = 0 Then
+        ' 0 is rejected here, and so is the -1 column default of the connection id.
+        If Me.UniqueParentId = 0 OrElse Me.UniqueParentId = -1 Then
             errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "GardeLin Api Connection must be specified."))
         End If
 

@@ -627,7 +627,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, broadCastEvents As
 				' The comparison uses the server date, not the local clock. A record that
 				' counts as already deleted returns Success with no change unless
 				' EnforceDelete is set.
-				If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)	' Already deleted
+				If retVal.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)	' Already deleted
 				If retVal.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Return retVal
 				' True is always passed here, so warnings never block a delete made through
 				' this path. Only errors do.
@@ -648,7 +648,7 @@ Public Overrides Function DeleteRecord(ByVal value As Object, broadCastEvents As
 				If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.Deleted, value)
 				retVal = New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
 			Catch ex As Exception
-				' Only SqlExceptions with this error code are turned into the foreign-key
+				' Only SqlExceptions with this error number are turned into the foreign-key
 				' constraint message. All other failures get the generic text below.
 				If TypeOf (ex) Is Data.SqlClient.SqlException Then
 					Dim sqlex As Data.SqlClient.SqlException = ex

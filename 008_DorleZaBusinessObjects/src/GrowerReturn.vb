@@ -711,7 +711,7 @@ Imports Torvovia.Core
                     ' A record whose DeletedDate is before the server date counts as already
                     ' deleted and returns OK without touching the database, unless EnforceDelete
                     ' is set.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.OK)
+                    If myResult.Result = IMethodResult.MethodResultStatus.OK AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.OK)
                     If myResult.Result = IMethodResult.MethodResultStatus.OK Then
                         ' Throwing here sends the message through the catch below, so the caller
                         ' gets a failed result and nothing is deleted.
@@ -1429,11 +1429,11 @@ Imports Torvovia.Core
     Public Overrides Function ValidateRecord() As System.Collections.Generic.List(Of Torvovia.Interfaces.IValidateRecordResult)
         Dim errors As New List(Of Torvovia.Interfaces.IValidateRecordResult)
 
-        If Me.OrderId = 0 Then
+        If Me.OrderId <= 0 Then
             errors.Add(New Torvovia.Core.ValidateRecordResult(GrowerReturn.FieldNames.OrderId, "Order must be specified."))
         End If
 
-        If Me.OrderLineId = 0 Then
+        If Me.OrderLineId <= 0 Then
             errors.Add(New Torvovia.Core.ValidateRecordResult(GrowerReturn.FieldNames.OrderLineId, "Order Line must be specified."))
         End If
 
@@ -1449,7 +1449,7 @@ Imports Torvovia.Core
             errors.Add(New Torvovia.Core.ValidateRecordResult(GrowerReturn.FieldNames.PaymentDate, "Payment Date must be specified."))
         End If
 
-        If Me.SupplierId = 0 Then
+        If Me.SupplierId <= 0 Then
             errors.Add(New Torvovia.Core.ValidateRecordResult(GrowerReturn.FieldNames.SupplierId, "Supplier must be specified."))
         End If
 

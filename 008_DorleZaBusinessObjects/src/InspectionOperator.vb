@@ -497,6 +497,7 @@ Public Class InspectionOperator
                     intId = CInt(checkedValues(x))
                     With filterArgs
                         .ClearFilterParameters()
+                        .Id("=") = intId
                     End With
                     If Not (RecordExists(filterArgs)) Then
                         AddNew()
@@ -510,6 +511,7 @@ Public Class InspectionOperator
                     intId = CInt(unCheckedValues(x))
                     With filterArgs
                         .ClearFilterParameters()
+                        .Id("=") = intId
                     End With
                     If RecordExists(filterArgs) Then
                         ' EnforceDelete stays True on this instance afterwards. DeleteRecord's
@@ -680,7 +682,7 @@ Public Class InspectionOperator
                 Try
                     result = OpenRecord(value)
                     'If the record is marked for delete then exit early... it is already deleted
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         'Record already deleted - Early exit to avoid problems.
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If

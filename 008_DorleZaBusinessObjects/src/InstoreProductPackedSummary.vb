@@ -446,11 +446,15 @@ Public Class InstoreProductPackedSummary
                     Dim valueKey As Integer = checkedValues(i)
                     With filterArgs
                         .ClearFilterParameters()
+                        .InstoreProductInwardSummaryId = parentKeyValue
+                        .PalletLineId = valueKey
 
                         If Not RecordExists(filterArgs) Then
                             ' AddNew replaces mDataRow, so any record loaded on this instance
                             ' before is discarded.
                             AddNew()
+                            InstoreProductInwardSummaryId = parentKeyValue
+                            PalletLineId = valueKey
 
                             ' Stops at the first failed save or delete and returns that result.
                             ' Items handled before it are not undone here.
@@ -466,7 +470,8 @@ Public Class InstoreProductPackedSummary
                     Dim valueKey As Integer = unCheckedValues(i)
                     With filterArgs
                         .ClearFilterParameters()
-                        .Id = valueKey
+                        .InstoreProductInwardSummaryId = parentKeyValue
+                        .PalletLineId = valueKey
 
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays True after this loop, so later DeleteRecord
@@ -625,7 +630,7 @@ Public Class InstoreProductPackedSummary
                     ' soft-deleted. Unless EnforceDelete is set, this returns success and changes
                     ' nothing. The server date is used so that every client compares against the
                     ' same clock.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If tempMethodResult.Result = IMethodResult.MethodResultStatus.Succeed AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Succeed)
                     End If
                     If tempMethodResult.Result <> IMethodResult.MethodResultStatus.Succeed Then

@@ -502,8 +502,12 @@ Public Class InwardsReceiptPackagaingMaterialSummary
             For Each value As Integer In checkedValues
 
                 .ClearFilterParameters()
+                .InwardsReceiptId("=") = keyId
+                .PackagingMaterialId("=") = value
                 If RecordExists(filterArgs) = False Then
                     Me.AddNew()
+                    Me.InwardsReceiptId = keyId
+                    Me.PackagingMaterialId = value
                     keyIdResult = SaveRecord(False)
                     If keyIdResult.Result <> IMethodResult.MethodResultStatus.OK Then
                         Return keyIdResult
@@ -514,6 +518,8 @@ Public Class InwardsReceiptPackagaingMaterialSummary
             'iterate thru the unchecked values array and delete records where possible.
             For Each value As Integer In unCheckedValues
                 .ClearFilterParameters()
+                .InwardsReceiptId("=") = keyId
+                .PackagingMaterialId("=") = value
                 If RecordExists(filterArgs) = True Then
                     Me.EnforceDelete = True
                     keyIdResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -692,7 +698,7 @@ Public Class InwardsReceiptPackagaingMaterialSummary
             ' A record whose DeletedDate is earlier than the server date counts as already
             ' deleted. It returns OK without running the delete command unless EnforceDelete is
             ' set. The server date is used, so the client clock plays no part in this test.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If result.Result = IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 result = New MethodResult(IMethodResult.MethodResultStatus.OK)
                 Return result
             End If

@@ -594,6 +594,7 @@ Partial Public Class LocationHeightRacking
                         Dim iId As Integer = CInt(checkedValues(iche))
 
                         .ClearFilterParameters()
+                        .Id = iId
                         If Not RecordExists(filterArgs) Then
                             Me.AddNew()
 
@@ -806,7 +807,7 @@ Partial Public Class LocationHeightRacking
                     ' ===================================================
                     '   Filter: Ensure the delete date is not in the future.
                     ' ---------------------------------------------------
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If oResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

@@ -529,7 +529,7 @@ Public Class LocationRoomArea
                 If Not HasChanges Then Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
                 Try
-                    Dim dbCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
+                    Using dbCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
 
                     ' Zero rows affected means the id was not found or the timestamp no longer
                     ' matched. ReOpenRequired tells the caller the in-memory copy is stale.
@@ -560,6 +560,7 @@ Public Class LocationRoomArea
                     OldId = ID
                     mbIsNew = False
                     mrOK.Result = IMethodResult.MethodResultStatus.Successful
+                    End Using
                 Catch ex As Exception
                     mrOK = New MethodResult("Error Saving Location Room Area", ex)
                 End Try
@@ -804,7 +805,7 @@ Public Class LocationRoomArea
 
                     ' A DeletedDate earlier than the server date counts as already deleted. The
                     ' call reports success without deleting again unless EnforceDelete is set.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If mr.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         'Record previously deleted
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If

@@ -823,7 +823,7 @@ Public Class LocationRow
           Dim mr As IMethodResult = OpenRecord(value)
 
           'Record has already been deleted.
-          If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+          If mr.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
           End If
 
@@ -1670,7 +1670,7 @@ Public Class LocationRow
 
       Return FetchListForComboControl(filterArgs, commandText, whereSql, selectSql, groupBySql)
     Catch ex As Exception
-      Return New DataTable
+      Throw
     End Try
   End Function
 #End Region 'Methods

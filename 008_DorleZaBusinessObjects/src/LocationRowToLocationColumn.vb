@@ -585,10 +585,14 @@ Public Class LocationRowToLocationColumn
                     For LocationRowToLocationColumnId = 0 To checkedValues.Length - 1
                         Dim childId As Integer = CInt(checkedValues(LocationRowToLocationColumnId))
                         .ClearFilterParameters()
+                        .LocationRowId("=") = myParentId
+                        .LocationColumnId("=") = childId
                         If Not Me.RecordExists(myDbFilter) Then
                             ' Insert Row
 
                             Me.AddNew()
+                            Me.LocationRowId = myParentId
+                            Me.LocationColumnId = childId
                             Dim saveRes As IMethodResult = Me.SaveRecord(False)
                             If saveRes.Result <> IMethodResult.MethodResultStatus.Successful Then Return saveRes
                         End If
@@ -772,7 +776,7 @@ Public Class LocationRowToLocationColumn
                     ' A record whose DeletedDate is before the server's current date is
                     ' reported as deleted successfully without running the delete, unless
                     ' EnforceDelete is set.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+                    If res.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End If
 

@@ -798,7 +798,7 @@ Public Class PackrunInstructions
 
                 Dim rsp = New MethodResult
                 If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, Me.EnforceDelete, rsp.ErrorMessage) Then
-                    If broadCastEvents Then BroadCast(IObjectEvents.zalbeRexAction.cbwDelete, Me.ID)
+                    If broadCastEvents Then BroadCast(IObjectEvents.zalbeRexAction.cbwDelete, value)
                     rsp.Result = IMethodResult.MethodResultStatus.Success
                 Else
                     rsp.Result = IMethodResult.MethodResultStatus.ServerSuppliedError
@@ -814,8 +814,8 @@ Public Class PackrunInstructions
 
                     ' The delete is skipped with Success when the loaded DeletedDate is
                     ' earlier than the server date and EnforceDelete is off. This comparison
-                    ' happens before the OpenRecord result is checked.
-                    If Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
+                    ' happens only after OpenRecord succeeded.
+                    If retMethodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(Me.mDbTransaction) And Not Me.EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

@@ -725,7 +725,7 @@ Public Class PackrunPackaging
                 Dim deleteResult As Torvovia.Interfaces.IMethodResult = New Torvovia.Core.MethodResult
                 With deleteResult
                     If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, .ErrorMessage) Then
-                        If broadCastEvents Then BroadCast(IObjectEvents.zalbeRexAction.Delete, ID)
+                        If broadCastEvents Then BroadCast(IObjectEvents.zalbeRexAction.Delete, value)
                         .Result = IMethodResult.MethodResultStatus.Success
                     Else
                         .Result = IMethodResult.MethodResultStatus.Failure
@@ -740,7 +740,7 @@ Public Class PackrunPackaging
                     ' deleted. In that case the call returns success without touching the row,
                     ' unless EnforceDelete is set. GetServerDate keeps the comparison on the
                     ' database clock rather than this machine's.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If myMethodResult.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New Torvovia.Core.MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

@@ -570,10 +570,16 @@ Public Class PackrunToGrader
             For i = 0 To checkedValues.Length - 1
                 Dim childValue As Integer = checkedValues(i)
                 .ClearFilterParameters()
+                If parentObjectTypeName IsNot Nothing AndAlso parentObjectTypeName.EndsWith(GetType(Grader).Name) Then
+                    .GraderId = parID : .PackrunId = childValue
+                Else
+                    .PackrunId = parID : .GraderId = childValue
+                End If
                 If Not RecordExists(filterArgs) Then
                     ' AddNew replaces mDataRow, so any record this object held before the call is
                     ' discarded at the first checked item.
                     AddNew()
+                    PackrunId = .PackrunId : GraderId = .GraderId
 
                     Dim r As IMethodResult = SaveRecord(False)
                     If r.Result <> IMethodResult.MethodResultStatus.Success Then
@@ -814,8 +820,8 @@ Public Class PackrunToGrader
             myResult = OpenRecord(value)
             ' A record whose DeletedDate is earlier than the server's current date is treated as
             ' already deleted. Success is returned without touching the database unless
-            ' EnforceDelete is set. This test runs before the OpenRecord result is checked.
-            If (DeletedDate < (mSysArgs.GetServerDate(mDbTransaction))) And (EnforceDelete = False) Then
+            ' EnforceDelete is set. This test runs only after the open succeeded.
+            If myResult.Result = IMethodResult.MethodResultStatus.Success AndAlso (DeletedDate < (mSysArgs.GetServerDate(mDbTransaction))) And (EnforceDelete = False) Then
                 myResult = New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Return myResult
             End If

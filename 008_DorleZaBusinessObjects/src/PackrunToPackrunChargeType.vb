@@ -421,8 +421,12 @@ Imports System.Runtime.Serialization
             For intCount As Integer = 0 To checkedValues.Length - 1
                 Dim loc_Id As Integer = CInt(checkedValues(intCount))
                 .ClearFilterParameters()
+                .PackrunId = parentRecordId
+                .PackrunChargeTypeId = loc_Id
                 If Not RecordExists(loc_CheckedArgs) Then
                     AddNew()
+                    PackrunId = parentRecordId
+                    PackrunChargeTypeId = loc_Id
                     Dim methodResult As IMethodResult = SaveRecord(False)
                     ' The loop stops at the first failure and returns that result. Rows
                     ' already saved in earlier passes stay saved.
@@ -571,7 +575,7 @@ Imports System.Runtime.Serialization
         Try
             iStatus = OpenRecord(value)
             '1555 - don't allow delete if already soft deleted, after the end of the running window
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+            If iStatus.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
 

@@ -644,6 +644,7 @@ Public Class Picker
                         Dim valueId As Integer = CInt(unCheckedValues(i))
                         With filterArgs
                             .ClearFilterParameters()
+                            .Id("=") = valueId
                         End With
 
                         If RecordExists(filterArgs) Then
@@ -846,7 +847,7 @@ Public Class Picker
                     ' A record whose DeletedDate is already earlier than the server date counts as
                     ' deleted, and the call returns success without deleting again. EnforceDelete
                     ' bypasses this so the delete goes ahead.
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If oResult.Result = MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(MethodResultStatus.Successful)
                     End If
 

@@ -622,8 +622,12 @@ Public Class ProductCodeAttributeToMask
                     For i = 0 To checkedValues.Length - 1
                         Dim selectId As Integer = CType(checkedValues(i), Integer)
                         .ClearFilterParameters()
+                        .ProductCodeMaskId("=") = id
+                        .ProductCodeAttributeId("=") = selectId
                         If RecordExists(filterArgs) = False Then
                             AddNew()
+                            ProductCodeMaskId = id
+                            ProductCodeAttributeId = selectId
                             Dim result = SaveRecord(False)
                             If result.Result <> IMethodResult.MethodResultStatus.Success Then
                                 Return result
@@ -821,7 +825,7 @@ Public Class ProductCodeAttributeToMask
 
                     ' When DeletedDate is earlier than the server date and EnforceDelete is off,
                     ' the call reports Success without running the delete command.
-                    If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not (EnforceDelete) Then
+                    If r.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not (EnforceDelete) Then
                         Return New MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
                     End If
                     If r.Result <> IMethodResult.MethodResultStatus.Success Then

@@ -667,6 +667,7 @@ Public Class ProductIssueLine
                     For idx = 0 To unCheckedValues.Length - 1
                         Dim FoundId As Integer = CType(unCheckedValues(idx), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = FoundId
                         RecordFound = Me.RecordExists(filterArgs)
                         If RecordFound Then
                             Dim DeleteResult As IMethodResult
@@ -849,7 +850,7 @@ Public Class ProductIssueLine
                         ' A record whose deleted date is already before the server date counts as
                         ' deleted. The call then succeeds without changing anything unless
                         ' EnforceDelete is set.
-                        If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                        If DeleteResult.Result = IMethodResult.MethodResultStatus.Successful AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                         End If
 

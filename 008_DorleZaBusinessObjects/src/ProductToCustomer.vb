@@ -801,8 +801,14 @@ Partial Public Class ProductToCustomer
             For index As Integer = 0 To checkedValues.Length - 1
                 Dim currentId As Integer = CInt(checkedValues(index))
                 .ClearFilterParameters()
+                If parentObjectTypeName IsNot Nothing AndAlso parentObjectTypeName.EndsWith(GetType(Customer).Name) Then
+                    .CustomerId("=") = iParentId : .ProductId("=") = currentId
+                Else
+                    .ProductId("=") = iParentId : .CustomerId("=") = currentId
+                End If
                 If Not RecordExists(filterArgs) Then
                     AddNew()
+                    ProductId = .ProductId : CustomerId = .CustomerId
                     returnValue = SaveRecord(False)       ' Don't broadcast
                     If returnValue.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return returnValue
@@ -1054,7 +1060,7 @@ Partial Public Class ProductToCustomer
 
             ' Make sure the record exists in the database.
             deleteResult = OpenRecord(value)
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+            If deleteResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                 ' Always delete a record which has already been marked as deleted.
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If

@@ -473,8 +473,12 @@ Public Class ProductToIdentifyingTag
           For iIndex As Integer = 0 To checkedValues.Length - 1
             Dim value As Integer = CInt(checkedValues(iIndex))
             .ClearFilterParameters()
+            .ProductId() = parentIdValue
+            .IdentifyingTagId() = value
             If Not RecordExists(oFilterArgs) Then
               AddNew()
+              ProductId = parentIdValue
+              IdentifyingTagId = value
               result1 = SaveRecord(False)
               If result1.Result <> IMethodResult.MethodResultStatus.Successful Then
                 Return result1
@@ -646,7 +650,7 @@ Public Class ProductToIdentifyingTag
           Dim result1 As IMethodResult = OpenRecord(value)
           ' A row whose DeletedDate is already before the server date counts as deleted and is
           ' left as it is, unless EnforceDelete is set.
-          If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+          If result1.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
           End If
 

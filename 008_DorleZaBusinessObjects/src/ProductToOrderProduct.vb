@@ -617,8 +617,12 @@ Public Class ProductToOrderProduct
        For i As Integer = 0 To CInt(checkedValues.Length - 1)
          Dim id As Integer = CInt(checkedValues(i))
          .ClearFilterParameters()
+         .ProductId = intParentId
+         .OrderProductId = id
          If RecordExists(args) = False Then
            AddNew()
+           ProductId = intParentId
+           OrderProductId = id
            Dim r As IMethodResult = SaveRecord(False)
            If r.Result <> IMethodResult.MethodResultStatus.OK Then
              'Return failure
@@ -888,7 +892,7 @@ Public Class ProductToOrderProduct
 
        'XCP80 (discussion on Friday 15-9-2017)
        'Only delete if not already deleted.
-       If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (EnforceDelete = False) Then
+       If r.Result = IMethodResult.MethodResultStatus.OK AndAlso (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And (EnforceDelete = False) Then
          'Already deleted - return success.
          Return New MethodResult(IMethodResult.MethodResultStatus.OK)
        End If

@@ -648,10 +648,14 @@ Public Class ProductToPalletTypeFacilityToMaterialSet
                     For i = 0 To checkedValues.Length - 1
                         checkedId = checkedValues(i)
                         .ClearFilterParameters()
+                        .ProductToPalletTypeId() = Id
+                        .FacilityId() = checkedId
                         If Not RecordExists(filterArgs) Then
 
                             '' Add it
                             AddNew()
+                            ProductToPalletTypeId = Id
+                            FacilityId = checkedId
                             ' Events are not broadcast for each item.
                             Dim result As IMethodResult = SaveRecord(False)
                             If result.Result <> IMethodResult.MethodResultStatus.Success Then
@@ -886,7 +890,7 @@ Public Class ProductToPalletTypeFacilityToMaterialSet
 
                     '' Is delete allowed
                     '' 1. Can it be deleted
-                    If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
                     '' 2. Does the parent record have permission to be deleted

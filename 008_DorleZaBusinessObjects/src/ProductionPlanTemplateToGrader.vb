@@ -660,9 +660,13 @@ Public Class ProductionPlanTemplateToGrader
                 Dim value As Integer = checkedValues(i)
                 'See if record exists
                 args.ClearFilterParameters()
+                args.ProductionPlanTemplateId("=") = deleteForeignKeyValue
+                args.GraderId("=") = value
                 'If record does not exist then add it
                 If RecordExists(args) = False Then
                     Me.AddNew()
+                    Me.ProductionPlanTemplateId = deleteForeignKeyValue
+                    Me.GraderId = value
                     Dim mr As IMethodResult = Me.SaveRecord(False)
                     If mr.Result <> IMethodResult.MethodResultStatus.OK Then
                         Return mr
@@ -873,7 +877,7 @@ Public Class ProductionPlanTemplateToGrader
             ' deleted, and OK is returned without running the delete, unless EnforceDelete is set.
             ' OpenRecord has just loaded the row into this instance, replacing whatever it held
             ' before.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+            If mr.Result = IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.OK)
             End If
 

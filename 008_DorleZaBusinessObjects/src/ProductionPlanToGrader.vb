@@ -458,8 +458,12 @@ Public Class ProductionPlanToGrader
                     For i = 0 To checkedValues.Length - 1
                         itemId = CType(checkedValues(i), Integer)
                         .ClearFilterParameters()
+                        .ProductionPlanId("=") = CInt(parentId)
+                        .GraderId("=") = itemId
                         If Not RecordExists(fa) Then
                             Me.AddNew()
+                            Me.ProductionPlanId = CInt(parentId)
+                            Me.GraderId = itemId
                             Dim methodResult As Torvovia.Interfaces.IMethodResult = Me.SaveRecord(False)
                             If methodResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
                                 Return methodResult
@@ -626,7 +630,7 @@ Public Class ProductionPlanToGrader
                         ' A record whose DeletedDate is earlier than the server date is
                         ' answered with success without touching the database, unless
                         ' EnforceDelete is set.
-                        If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+                        If result.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                             Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
                         End If
 

@@ -308,8 +308,12 @@ Public Class ProductionPlanToOrderLine
             For i = 0 To checkedValues.Length - 1
                 deletedId = CInt(checkedValues(i))
                 .ClearFilterParameters()
+                .ProductionPlanId() = searchId
+                .OrderLineId() = deletedId
                 If Not Me.RecordExists(filterArgs) Then
                     Me.AddNew()
+                    Me.ProductionPlanId = searchId
+                    Me.OrderLineId = deletedId
                     Dim result = SaveRecord(False)
                     If result.Result <> IMethodResult.MethodResultStatus.OK Then Return result
                 End If
@@ -487,7 +491,7 @@ Public Class ProductionPlanToOrderLine
                     callResult = Me.OpenRecord(value)
                     ' A DeletedDate earlier than the server date counts as already deleted. The
                     ' call then returns OK without touching the row, unless EnforceDelete is set.
-                    If Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+                    If callResult.Result = IMethodResult.MethodResultStatus.OK AndAlso Me.DeletedDate < Me.mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.OK)
                     End If
                     If callResult.Result <> IMethodResult.MethodResultStatus.OK Then Return callResult

@@ -462,6 +462,7 @@ Public Class ReworkPackrunTemplateHandlingUnit
 
         For Each id As Integer In unCheckedValues
             fp.ClearFilterParameters()
+            fp.Id("=") = id
             If RecordExists(filterArgs) Then
                 ' EnforceDelete stays True on this instance after the loop. Later deletes through
                 ' it skip the already-deleted shortcut, and GetDeleteFilterArguments clears the
@@ -681,7 +682,7 @@ Public Class ReworkPackrunTemplateHandlingUnit
             ' A DeletedDate earlier than the server date counts as already deleted, and Success is
             ' returned without touching the row. EnforceDelete bypasses this so the delete command
             ' still runs.
-            If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
+            If actResult.Result = IMethodResult.MethodResultStatus.Success AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not Me.EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
 

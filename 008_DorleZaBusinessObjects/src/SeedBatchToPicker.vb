@@ -639,11 +639,15 @@ Public Class SeedBatchToPicker
                         '## FIRSTLY to find out if this record has already been setup:
                         '
                         .ClearFilterParameters()
+                        .SeedBatchId = id
+                        .PickerId = objectId
                         If RecordExists(filterArgs) = False Then
                             '
                             '## INSERT THIS RECORD:
                             '
                             Me.AddNew()
+                            Me.SeedBatchId = id
+                            Me.PickerId = objectId
                             '
                             '## SAVE:
                             '
@@ -880,7 +884,7 @@ Public Class SeedBatchToPicker
                     Try
                         myResult = Me.OpenRecord(value)
                         '## Can't delete records prior to the current DeletedDate unless we are doing an enforced delete
-                        If Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
+                        If myResult.Result = IMethodResult.MethodResultStatus.SuccessWithResults AndAlso Me.DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Me.EnforceDelete = False Then
                             Return New MethodResult(IMethodResult.MethodResultStatus.SuccessWithResults)
                         End If
 

@@ -679,6 +679,7 @@ Imports System.Reflection
                     For idx = 0 To (unCheckedValues.Length - 1)
                         iValue = CType(unCheckedValues(idx), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = iValue
                         ' If the record exists .. delete it
                         If (RecordExists(args) = True) Then
                             EnforceDelete = True
@@ -905,7 +906,7 @@ Imports System.Reflection
                 Try
                     result = OpenRecord(value)
 
-                    If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False) Then
+                    If result.Result = IMethodResult.MethodResultStatus.Success AndAlso (DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False) Then
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 

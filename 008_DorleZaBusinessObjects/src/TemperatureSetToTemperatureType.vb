@@ -540,12 +540,16 @@ Inherits BaseBusinessClass
             Dim iChildId = CInt(checkedValues(iChecked))
 
             .ClearFilterParameters()
+            .TemperatureSetId("=") = iParentId
+            .TemperatureTypeId("=") = iChildId
 
 
             'Now Look for Existing Record in table
             If Not RecordExists(filterArgs) Then
               'Insert
               AddNew()
+              TemperatureSetId = iParentId
+              TemperatureTypeId = iChildId
 
               ' Saved with events off. The first failed insert stops the loop and is returned, and
               ' earlier inserts are not undone by this method.
@@ -785,7 +789,7 @@ Inherits BaseBusinessClass
 
           ' When the stored DeletedDate is earlier than the server date and EnforceDelete is off,
           ' success is returned and no row is removed.
-          If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+          If result.Result = IMethodResult.MethodResultStatus.Successful AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
           End If
 

@@ -490,6 +490,7 @@ Public Class TemperatureType
 					'For each unchecked value that _does_ exist delete it
 					For Each unCheckedId As Int32 In unCheckedValues
 						.ClearFilterParameters()
+						.Id("=") = unCheckedId
 						If RecordExists(filterArgs) Then
 							EnforceDelete = True
 							Dim result = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -668,7 +669,7 @@ Public Class TemperatureType
 					'Open record to check current status
 					result = OpenRecord(value)
 					'No need to process record if already deleted. Nothing to do.
-					If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
+					If result.Result = IMethodResult.MethodResultStatus.OK AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And EnforceDelete = False Then
 						Return New MethodResult(IMethodResult.MethodResultStatus.OK)
 					End If
 

@@ -508,9 +508,13 @@ Public Class TemplateGraderSetupToGrader
             For i As Integer = 0 To checkedValues.Length - 1
                 DoWhenChecked = checkedValues(i)
                 .ClearFilterParameters()
+                .TemplateGraderSetupId("=") = lParentId
+                .GraderId("=") = DoWhenChecked
                 If Not RecordExists(fArgs) Then
                     'Row does not exist
                     AddNew()
+                    TemplateGraderSetupId = lParentId
+                    GraderId = DoWhenChecked
                     ' No per-row broadcast is sent while a checked list is being saved.
                     result = SaveRecord(False)
                     If result.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
@@ -705,7 +709,7 @@ Public Class TemplateGraderSetupToGrader
             ' A record whose DeletedDate is earlier than the server's current date counts as
             ' already deleted, and Success is returned without deleting again. EnforceDelete
             ' bypasses this.
-            If DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
+            If result.Result = IMethodResult.MethodResultStatus.Success AndAlso DeletedDate < mSysArgs.GetServerDate(mDbTransaction) And Not EnforceDelete Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
             'If record does not exist or is archived then return the error

@@ -738,9 +738,6 @@ Public Class HandlingUnitType : Inherits BaseBusinessClass : Implements ICharact
                 ' EnforceDelete forces the full path.
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             End If
-            If rslt.Result <> IMethodResult.MethodResultStatus.Success Then
-                Return rslt
-            End If
 
             ' check if delete allowed
             rslt = DeleteRecordOK(value, True)

@@ -902,11 +902,11 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
             'Open the record
             Dim result As IMethodResult
             result = OpenRecord(value)
+            If result.Result <> IMethodResult.MethodResultStatus.Pass Then Return result
+
             ' A DeletedDate earlier than the server date marks a record as already
             ' soft-deleted. Deleting it again returns Pass without any change unless
             ' EnforceDelete is set.
-            If result.Result <> IMethodResult.MethodResultStatus.Pass Then Return result
-
             If (DeletedDate < mSysArgs.GetServerDate(mDbTransaction)) And Not EnforceDelete Then Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
 
             'Determine if the record can be deleted

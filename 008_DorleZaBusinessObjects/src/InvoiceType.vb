@@ -965,10 +965,6 @@ Public Class InvoiceType
                         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                     End If
 
-                    If methodResult.Result <> IMethodResult.MethodResultStatus.Success Then
-                        Return methodResult
-                    End If
-
                     '---  Check if the record is being used by other records. Give developer the
                     '     opportunity to override deletion or provide a warning
 

@@ -560,6 +560,7 @@ Public Class PackrunToGrader
 
 
         Dim parID As Integer = parentId
+        Dim parentIsGrader As Boolean = parentObjectTypeName IsNot Nothing AndAlso parentObjectTypeName.EndsWith(GetType(Grader).Name)
         Dim filterArgs As New PackrunToGrader.FilterArguments
         With filterArgs
 
@@ -570,7 +571,7 @@ Public Class PackrunToGrader
             For i = 0 To checkedValues.Length - 1
                 Dim childValue As Integer = checkedValues(i)
                 .ClearFilterParameters()
-                If parentObjectTypeName IsNot Nothing AndAlso parentObjectTypeName.EndsWith(GetType(Grader).Name) Then
+                If parentIsGrader Then
                     .GraderId = parID : .PackrunId = childValue
                 Else
                     .PackrunId = parID : .GraderId = childValue
@@ -591,7 +592,7 @@ Public Class PackrunToGrader
             For i = 0 To unCheckedValues.Length - 1
                 Dim childValue As Integer = unCheckedValues(i)
                 .ClearFilterParameters()
-                If parentObjectTypeName IsNot Nothing AndAlso parentObjectTypeName.EndsWith(GetType(Grader).Name) Then
+                If parentIsGrader Then
                     .GraderId = parID : .PackrunId = childValue
                 Else
                     .PackrunId = parID : .GraderId = childValue

@@ -791,6 +791,7 @@ Partial Public Class ProductToCustomer
         End If
 
         Dim iParentId As Integer = CInt(parentId)
+        Dim parentIsCustomer As Boolean = parentObjectTypeName IsNot Nothing AndAlso parentObjectTypeName.EndsWith(GetType(Customer).Name)
 
         Dim filterArgs As FilterArguments
 
@@ -801,7 +802,7 @@ Partial Public Class ProductToCustomer
             For index As Integer = 0 To checkedValues.Length - 1
                 Dim currentId As Integer = CInt(checkedValues(index))
                 .ClearFilterParameters()
-                If parentObjectTypeName IsNot Nothing AndAlso parentObjectTypeName.EndsWith(GetType(Customer).Name) Then
+                If parentIsCustomer Then
                     .CustomerId("=") = iParentId : .ProductId("=") = currentId
                 Else
                     .ProductId("=") = iParentId : .CustomerId("=") = currentId
@@ -820,7 +821,7 @@ Partial Public Class ProductToCustomer
             For index As Integer = 0 To unCheckedValues.Length - 1
                 Dim currentId As Integer = CInt(unCheckedValues(index))
                 .ClearFilterParameters()
-                If parentObjectTypeName IsNot Nothing AndAlso parentObjectTypeName.EndsWith(GetType(Customer).Name) Then
+                If parentIsCustomer Then
                     .CustomerId("=") = iParentId : .ProductId("=") = currentId
                 Else
                     .ProductId("=") = iParentId : .CustomerId("=") = currentId

@@ -33,7 +33,7 @@ Public Class MarketStoreHelper
         CreateBody()
         CreateTransaction()
 
-        Dim csv As CsvFileWriter = New CsvFileWriter(_csvDs, path, String.Format("EXO{0}{1}.csv", Now.ToString("ddMMyyyy"), Now.ToString("hhmmss")))
+        Dim csv As CsvFileWriter = New CsvFileWriter(_csvDs, path, String.Format("EXO{0}{1}.csv", Now.ToString("ddMMyyyy"), Now.ToString("HHmmss")))
         Dim result = csv.CreateCsvFile()
 
         If result.Result <> IMethodResult.MethodResultStatus.OK Then

@@ -103,12 +103,13 @@ Public Class MasterDetailBaseDataProvider
     End Function
 
     ''' <summary>
-    ''' The key is the field values appended in the given order, and a DBNull value appends nothing.
+    ''' The key is the field values, each prefixed by its length, appended in the given order, and a DBNull value appends as empty text.
     ''' </summary>
     Protected Friend Function GroupData(ByVal dr As DataRow, ByVal groupFields() As String) As String
         Dim result As New System.Text.StringBuilder()
         For Each g In groupFields
-            result.Append(dr(g))
+            Dim value As String = dr(g).ToString()
+            result.Append(value.Length).Append(":"c).Append(value)
         Next
         Return result.ToString
     End Function

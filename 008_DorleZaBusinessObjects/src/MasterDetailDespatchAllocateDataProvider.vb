@@ -160,11 +160,11 @@ Public Class MasterDetailDespatchAllocateDataProvider
             If unitPack.Count >= (g.Count / 2) Then 'only divide into weight pack if greater than half pack (handles brassicas and coolstar out of pool)
                 ' The pallet then counts as one. Each unit pack gets its share of the group's
                 ' whole weight, so weights 10 and 30 give 0.25 and 0.75. A zero total weight
-                ' makes the Decimal division throw DivideByZeroException.
+                ' leaves the unit packs' quantities as they are.
                 newDataRow(TotalQuantityFieldName) = 1
                 Dim totalWeight = g.Sum(Function(dr) CDec(dr("Weight")))
                 For Each dr In unitPack
-                    dr(PackQuantityFieldName) = CDec(dr("Weight")) / totalWeight
+                    If totalWeight <> 0 Then dr(PackQuantityFieldName) = CDec(dr("Weight")) / totalWeight
                 Next
             End If
             ' True when the pallet holds more than one distinct ProductId.
@@ -229,7 +229,7 @@ Public Class MasterDetailDespatchAllocateDataProvider
             Dim unitPack = g.Where(Function(dr) dr("OrderUnitTypeID") <> OrderUnitType.OrderUnitTypeIndex.Kg)
             If unitPack.Count > 0 Then
                 'unit pack will always have a pack quantity of 1
-                For Each dr In g
+                For Each dr In unitPack
                     Dim newDataRow As DataRow = dtCopy.LoadDataRow(dr.ItemArray, True)
                     newDataRow(PackQuantityFieldName) = 1
                 Next

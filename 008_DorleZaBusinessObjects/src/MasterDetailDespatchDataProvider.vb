@@ -180,12 +180,12 @@ Public Class MasterDetailDespatchDataProvider
                 ' up to 1.
                 nw(TotalQuantityFieldName) = 1
                 Dim totWeight = grp.Sum(Function(dr As DataRow) CDec(dr("Weight")))
-                ' With zero total weight, the ratio step is skipped, and so is the
-                ' MixedMaterial assignment below, which leaves that pallet's flag at False.
-                If totWeight = 0 Then Continue For
+                ' With zero total weight, the ratio step is skipped.
+                If totWeight <> 0 Then
                 For Each gr In fruitWeighingGroup
                     gr(PackQuantityFieldName) = CDec(gr("Weight")) / totWeight
                 Next
+                End If
             End If
 
             ' The pallet is flagged as mixed when its rows hold more than one distinct

@@ -237,11 +237,8 @@ Public Class MasterDetailDespatchInventoryDataProvider
                 ' Get the total weight of all packs on the pallet
                 Dim tot_weight = grp.Sum(Function(dr) CDec(dr.Item("Weight")))
 
-                ' Avoids dividing by zero, but it also skips the mixed material flag, which then
-                ' stays False for this pallet.
-                If tot_weight = 0 Then
-                    Continue For
-                End If
+                ' Avoids dividing by zero; the mixed material flag below is still set for this pallet.
+                If tot_weight <> 0 Then
 
                 ' Then change the pack quantity of those packs to represent their share of the total weight
                 For Each row In gr2
@@ -249,6 +246,7 @@ Public Class MasterDetailDespatchInventoryDataProvider
                     ' kg and 100 kg on a 400 kg pallet become 0.75 and 0.25.
                     row.Item(PackQuantityFieldName) = CDec(row.Item("Weight")) / tot_weight
                 Next
+                End If
 
             End If
 
@@ -311,7 +309,7 @@ Public Class MasterDetailDespatchInventoryDataProvider
                 Dim drMaster As DataRow = PcktDT.LoadDataRow(nonFruitPacks.First.ItemArray, True)
 
                 ' Sum the weight field based on the records being grouped. This will be the total weight of the group
-                drMaster.Item(PackQuantityFieldName) = gr _
+                drMaster.Item(PackQuantityFieldName) = nonFruitPacks _
                                                           .Sum(Function(dr) CDec(dr.Item("Weight")))
             End If
 
@@ -334,7 +332,7 @@ Public Class MasterDetailDespatchInventoryDataProvider
             Else
                 If fruitPacks.Count > 0 Then
                     'add each pack to the new table
-                    For Each dr In gr
+                    For Each dr In fruitPacks
                         Dim drDetail As DataRow = PcktDT.LoadDataRow(dr.ItemArray, True)
                         drDetail.Item(PackQuantityFieldName) = 1
                     Next

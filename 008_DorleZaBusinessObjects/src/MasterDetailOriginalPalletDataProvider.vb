@@ -99,7 +99,7 @@ Public Class MasterDetailOriginalPalletDataProvider
     Public Function GetMasterDetailData(args As IFilterArguments) As DataSet Implements IMasterDetailDataProvider.GetMasterDetailData
         Dim dtOrig = New Pallet(_sysArgs).GetOriginalPalletData(args)
 
-        ' Master rows are split by both fields, but the relation joins on pallet number only.
+        ' Master rows are split by both fields, and the relation joins on both fields.
         Return GetDataSetFromDataTable(dtOrig, {"PalletNumber", "FacilityCode"}, "PalletNumber", "PalletNumber")
     End Function
 
@@ -134,9 +134,12 @@ Public Class MasterDetailOriginalPalletDataProvider
         Dim dataSet = New DataSet
         dataSet.Tables.Add(dtMaster)
         dataSet.Tables.Add(dtDetail)
-        ' Adding the relation also puts a unique constraint on master PalletNumber. If one
-        ' pallet number appears under two facility codes, this throws.
-        dataSet.Relations.Add(New DataRelation("Detail", dtMaster.Columns(masterRelationField), dtDetail.Columns(detailRelationField)))
+        ' The relation joins on the relation field plus the group fields, so its unique
+        ' constraint matches the master grouping.
+        Dim extraFields = groupFields.Where(Function(f) f <> masterRelationField AndAlso f <> detailRelationField).ToArray
+        Dim masterColumns = {dtMaster.Columns(masterRelationField)}.Concat(extraFields.Select(Function(f) dtMaster.Columns(f))).ToArray
+        Dim detailColumns = {dtDetail.Columns(detailRelationField)}.Concat(extraFields.Select(Function(f) dtDetail.Columns(f))).ToArray
+        dataSet.Relations.Add(New DataRelation("Detail", masterColumns, detailColumns))
 
         Return dataSet
     End Function

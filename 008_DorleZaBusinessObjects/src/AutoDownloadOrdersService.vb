@@ -13,12 +13,14 @@ Public Class AutoDownloadOrdersService
     ''' <summary>
     ''' Builds a new client and channel on every call. Nothing is cached between calls.
     ''' </summary>
-    Private Function CreateServicesClient() As IFreshPackMultiServices
-        Return (New MultiServicesClient(_servicesUri)).Client()
+    Private Function CreateServicesClient() As MultiServicesClient
+        Return New MultiServicesClient(_servicesUri)
     End Function
 
     Public Sub AutoDownloadOrders() Implements IFreshPackMultiAutoDownloadOrdersService.AutoDownloadOrders
         ' Starts the order download on the remote service.
-        CreateServicesClient().AutoDownloadOrders()
+        Using servicesClient As MultiServicesClient = CreateServicesClient()
+            servicesClient.Client.AutoDownloadOrders()
+        End Using
     End Sub
 End Class

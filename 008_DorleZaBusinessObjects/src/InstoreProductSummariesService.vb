@@ -12,12 +12,14 @@ Public Class InstoreProductSummariesService
     ''' <summary>
     ''' A fresh client is created for each call, from the URI given to the constructor.
     ''' </summary>
-    Private Function CreateServicesClient() As IFreshPackMultiServices
-        Return (New MultiServicesClient(_servicesUri)).Client()
+    Private Function CreateServicesClient() As MultiServicesClient
+        Return New MultiServicesClient(_servicesUri)
     End Function
 
     Public Sub CalculateInstoreProductSummaries() Implements IFreshPackMultiInstoreProductSummariesService.CalculateInstoreProductSummaries
         ' Runs the in-store product summary calculation on the remote service.
-        CreateServicesClient.CalculateInstoreProductSummaries()
+        Using servicesClient As MultiServicesClient = CreateServicesClient()
+            servicesClient.Client.CalculateInstoreProductSummaries()
+        End Using
     End Sub
 End Class

@@ -13,13 +13,15 @@ Public Class InwardsReceiptImportService
     ''' <summary>
     ''' Each call creates its own client and channel from the stored URI.
     ''' </summary>
-    Private Function CreateServicesClient() As IFreshPackMultiServices
-        Return (New MultiServicesClient(_servicesUri)).Client()
+    Private Function CreateServicesClient() As MultiServicesClient
+        Return New MultiServicesClient(_servicesUri)
     End Function
 
     Public Sub ImportReceipts() Implements IInwardsReceiptImportService.ImportReceipts
         ' Asks the remote service to import inwards receipts.
-        CreateServicesClient.ImportReceipts()
+        Using servicesClient As MultiServicesClient = CreateServicesClient()
+            servicesClient.Client.ImportReceipts()
+        End Using
     End Sub
 
 End Class

@@ -12,12 +12,14 @@ Public Class OfflineReceiptSyncService
     ''' <summary>
     ''' A new client and channel are created for each call from the stored URI.
     ''' </summary>
-    Private Function CreateServicesClient() As IFreshPackMultiServices
-        Return (New MultiServicesClient(_servicesUri)).Client()
+    Private Function CreateServicesClient() As MultiServicesClient
+        Return New MultiServicesClient(_servicesUri)
     End Function
 
     Public Sub ProcessUnsyncedReceiptData() Implements IFreshPackMultiOfflineReceiptService.ProcessUnsyncedReceiptData
         ' Sends unsynced receipt data for processing on the remote service.
-        CreateServicesClient.ProcessUnsyncedReceiptData()
+        Using servicesClient As MultiServicesClient = CreateServicesClient()
+            servicesClient.Client.ProcessUnsyncedReceiptData()
+        End Using
     End Sub
 End Class

@@ -13,15 +13,17 @@ Public Class PackSummaryService
     ''' <summary>
     ''' A separate client is created for each call.
     ''' </summary>
-    Private Function CreateServicesClient() As IFreshPackMultiServices
-        Return (New MultiServicesClient(_servicesUri)).Client()
+    Private Function CreateServicesClient() As MultiServicesClient
+        Return New MultiServicesClient(_servicesUri)
     End Function
 
     ''' <summary>
     ''' The interface method ExportPackSummaries calls the remote operation named ExportSummaries.
     ''' </summary>
     Public Sub ExportPackSummaries() Implements IFreshPackMultiPackSummaryService.ExportPackSummaries
-        CreateServicesClient.ExportSummaries()
+        Using servicesClient As MultiServicesClient = CreateServicesClient()
+            servicesClient.Client.ExportSummaries()
+        End Using
     End Sub
 
 End Class

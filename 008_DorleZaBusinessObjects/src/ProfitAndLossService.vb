@@ -12,12 +12,14 @@ Public Class ProfitAndLossService
     ''' <summary>
     ''' A new client is created for every call.
     ''' </summary>
-    Private Function CreateServicesClient() As IFreshPackMultiServices
-        Return (New MultiServicesClient(_servicesUri)).Client()
+    Private Function CreateServicesClient() As MultiServicesClient
+        Return New MultiServicesClient(_servicesUri)
     End Function
 
     Public Sub RecalculatePnl() Implements IFreshPackMultiPnlService.RecalculatePnl
         ' Asks the remote service to recalculate profit and loss.
-        CreateServicesClient.RecalculatePnl()
+        Using servicesClient As MultiServicesClient = CreateServicesClient()
+            servicesClient.Client.RecalculatePnl()
+        End Using
     End Sub
 End Class

@@ -13,12 +13,14 @@ Public Class SohService
     ''' <summary>
     ''' A new client is created for every call.
     ''' </summary>
-    Private Function CreateServicesClient() As IFreshPackMultiServices
-        Return (New MultiServicesClient(_servicesUri)).Client()
+    Private Function CreateServicesClient() As MultiServicesClient
+        Return New MultiServicesClient(_servicesUri)
     End Function
 
     Public Sub ExportSoh() Implements IFreshPackMultiSohService.ExportSoh
         ' Runs the stock-on-hand export on the remote service.
-        CreateServicesClient.ExportSoh()
+        Using servicesClient As MultiServicesClient = CreateServicesClient()
+            servicesClient.Client.ExportSoh()
+        End Using
     End Sub
 End Class

@@ -12,12 +12,14 @@ Public Class StockDeletionService
     ''' <summary>
     ''' A new client and channel are created on each call.
     ''' </summary>
-    Private Function CreateServicesClient() As IFreshPackMultiServices
-        Return (New MultiServicesClient(_servicesUri)).Client()
+    Private Function CreateServicesClient() As MultiServicesClient
+        Return New MultiServicesClient(_servicesUri)
     End Function
 
     Public Sub AutoDeleteStock() Implements IFreshPackMultiStockDeletionService.AutoDeleteStock
         ' Triggers automatic stock deletion on the remote service.
-        CreateServicesClient.AutoDeleteStock()
+        Using servicesClient As MultiServicesClient = CreateServicesClient()
+            servicesClient.Client.AutoDeleteStock()
+        End Using
     End Sub
 End Class

@@ -12,13 +12,15 @@ Public Class SystemService
     ''' <summary>
     ''' A new client is created for every call.
     ''' </summary>
-    Private Function CreateServicesClient() As IFreshPackMultiServices
-        Return (New MultiServicesClient(_servicesUri)).Client()
+    Private Function CreateServicesClient() As MultiServicesClient
+        Return New MultiServicesClient(_servicesUri)
     End Function
 
     Public Sub Recycle() Implements IFreshPackMultiSystemService.Recycle
         ' Sends the Recycle request to the remote service.
-        CreateServicesClient.Recycle()
+        Using servicesClient As MultiServicesClient = CreateServicesClient()
+            servicesClient.Client.Recycle()
+        End Using
     End Sub
 
 End Class

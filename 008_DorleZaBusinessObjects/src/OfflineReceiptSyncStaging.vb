@@ -278,7 +278,7 @@ Partial Public Class OfflineReceiptSyncStaging
     Public ReadOnly Property OfflineReceiptSyncErrors As List(Of OfflineReceiptSyncError)
         Get
             Dim obj = New OfflineReceiptSyncError(mSysArgs, mDbTransaction)
-            Return obj.ListAsOfflineReceiptSyncErrorsByOfflineReceiptSyncStagingId(CInt(ID), CreatedDateTime)
+            Return obj.ListAsOfflineReceiptSyncErrorsByOfflineReceiptSyncStagingId(CInt(ID), Constants.EmptyDateValue)
         End Get
     End Property
 #End Region

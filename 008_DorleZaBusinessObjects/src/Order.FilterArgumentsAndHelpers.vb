@@ -344,7 +344,7 @@ Partial Public Class Order
                                         "FROM [Order] INNER JOIN " & _
                                         "OrderLine ON [Order].OrderID = OrderLine.OrderID INNER JOIN " & _
                                         "Product ON OrderLine.ProductID = Product.ProductId LEFT OUTER JOIN " & _
-                                        "ProductToPalletType ON Product.ProductId = ProductToPalletType.ProductId"
+                                        "ProductToPalletType ON Product.ProductId = ProductToPalletType.ProductId AND ProductToPalletType.DeletedDate = '2099-12-31'"
 
         Const groupBy As String = " GROUP BY [Order].OrderID, Product.ProductCode, Product.ProductDescription, Product.Weight, ProductToPalletType.UnitsPerPallet, OrderLine.OrderUnitTypeID, ProductToPalletType.ProductToPalletTypeId"
 
@@ -355,7 +355,7 @@ Partial Public Class Order
         ' above always producing at least one condition. The literal date must match the marker
         ' used for live rows; the default packDate in CreateOrderedProductOrderLine uses the same
         ' date.
-        whereClause &= " AND (OrderLine.DeletedDate = '2099-12-31') AND (ProductToPalletType.DeletedDate = '2099-12-31')"
+        whereClause &= " AND (OrderLine.DeletedDate = '2099-12-31')"
 
         Using cmd As DbCommand = Data.CreateCommand(mSysArgs, mDbTransaction, filterArgs.FilterParameters, commandText, whereClause, groupBy)
             Dim dt As DataTable = Data.ExecuteDataTable(mSysArgs, mDbTransaction, cmd)
@@ -485,6 +485,7 @@ Partial Public Class Order
                 Dim ol As New OrderLine(mSysArgs, mDbTransaction)
                 Dim orderLineFilterArgs As New OrderLine.FilterArguments
                 orderLineFilterArgs.ProductId("=") = prodId
+                orderLineFilterArgs.FilterParameters.Add(New FilterParameter("[dbo].[OrderLine]", "OrderID", DbType.Int32, orderId))
                 ' An existing line for the mapped product is returned as it is and no new line is
                 ' created.
                 If ol.OpenRecordByFilterArguments(orderLineFilterArgs).IsSuccessful Then

@@ -162,6 +162,7 @@ Partial Public Class Order
             ' Commit the database first, then commit the cached object events. newOrderId is
             ' only written on success and keeps its incoming value on failure.
             tran.Commit()
+            con.Close()
             mSysArgs.ObjectEvents.CacheObjectTypeCommit()
             newOrderId = CInt(myOrder.ID)
             myResult = New MethodResult(IMethodResult.MethodResultStatus.OK)
@@ -321,7 +322,7 @@ Partial Public Class Order
                 ' Lines that fail to reopen are skipped and keep their old price.
                 If line.OpenRecord(CInt(line.ID)).Result <> IMethodResult.MethodResultStatus.OK Then Continue For
                 line.PricePerUnit = pricePerUnit
-                line.SaveRecord()
+                line.SaveRecord().ThrowIfError()
             Next
             Return New MethodResult(IMethodResult.MethodResultStatus.OK)
         Catch ex As Exception

@@ -286,7 +286,7 @@ Partial Public Class OrderLine
 
     ' All three conditions must hold before the ordered-product line is required.
     If ValidateOrderProduct AndAlso Registry.AppReg(mSysArgs).UseOrderProductsV2 AndAlso OrderedProductOrderLineId <= 0 Then
-      oResults.Add(New ValidateRecordResult("SubCustomerId", "Order product line must be specified."))
+      oResults.Add(New ValidateRecordResult("OrderedProductOrderLineId", "Order product line must be specified."))
     End If
 
     Return oResults

@@ -286,10 +286,10 @@ vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & " where ol.OrderlineId = OrderLi
         ' The registry read and the SQL build sit outside the Try, so a failure here reaches the
         ' caller instead of returning Nothing.
         Dim enableFacilityOnOrderLine As Boolean = Registry.AppReg(mSysArgs).EnableFacilityOnOrderLine
-        ' AND binds tighter than OR in SQL, so this text is appended straight after the HAVING
-        ' conditions and lines of the order with FacilityId -1 are returned alongside those of the
-        ' requested facility.
-        Dim enableFacilityOnOrderLineParams As String = If(enableFacilityOnOrderLine, " AND (dbo.OrderLine.OrderID = @OrderID AND Orderline.FacilityId = @facilityId) OR (dbo.OrderLine.OrderID = @OrderID AND Orderline.FacilityId = -1)", "")
+        ' AND binds tighter than OR in SQL, so the OR is wrapped in parentheses before it is
+        ' appended after the HAVING conditions, and lines of the order with FacilityId -1 are
+        ' returned alongside those of the requested facility.
+        Dim enableFacilityOnOrderLineParams As String = If(enableFacilityOnOrderLine, " AND ((dbo.OrderLine.OrderID = @OrderID AND Orderline.FacilityId = @facilityId) OR (dbo.OrderLine.OrderID = @OrderID AND Orderline.FacilityId = -1))", "")
 
         ' The RIGHT OUTER JOINs keep order lines that have no packs, which then show 0 units
         ' dispatched and QuantityRemaining equal to Quantity. For example, Quantity 10 with 3

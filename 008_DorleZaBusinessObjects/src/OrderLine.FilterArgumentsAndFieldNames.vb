@@ -13,7 +13,7 @@ Partial Public Class OrderLine
         ''' </summary>
         WriteOnly Property Ids(Optional ByVal arithOperator As String = "=") As List(Of Integer)
             Set(ByVal value As List(Of Integer))
-                SetFilter(OrderLine.TABLE_NAME, "OrderLineID", DbType.Int32, value, "=")
+                SetFilter(OrderLine.TABLE_NAME, "OrderLineID", DbType.Int32, value, arithOperator)
             End Set
         End Property
         ''' <summary>

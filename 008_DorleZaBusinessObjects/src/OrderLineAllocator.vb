@@ -126,7 +126,7 @@ Public Class OrderLineAllocator
         Dim amount As Decimal = quantity
         If Not allowOverAllocation Then
             'work out the amount we will be using, don't use all if we don't have enough
-            amount = Math.Min(quantity, Math.Abs(OrderLineQuantitiesMap(orderLineId).Remaining))
+            amount = Math.Min(quantity, Math.Max(0D, OrderLineQuantitiesMap(orderLineId).Remaining))
         End If
 
         ' A zero or negative amount changes nothing and records no key.
@@ -209,6 +209,8 @@ Public Class OrderLineAllocator
                 If OrderLineQuantitiesMap(orderLineId).Allocated <= 0 Then
                     AllocatedToOrderLinesMap(key).RemoveAll(Function(v) v = orderLineId)
                 End If
+            Else
+                returnQuantity = 0
             End If
         End If
 

@@ -331,16 +331,17 @@ Public Class OrderLineDespatchPalletValidator
         End If
 
         If Order.Facility.SpecifyTransferValidation Then
-            ' For order type 2 with strict transfer validation, this order-line check is skipped;
-            ' otherwise the product must appear in the valid list.
-            If (Order.Facility.StrictTransferValidation AndAlso Order.OrderTypeId = 2) OrElse validProductIds.Contains(productId) Then
+            ' For order type 2 with strict transfer validation, and in relaxed mode (where the
+            ' produce check below decides), this order-line check is skipped; otherwise the
+            ' product must appear in the valid list.
+            If (Order.Facility.StrictTransferValidation AndAlso Order.OrderTypeId = 2) OrElse Not _strictValidation OrElse validProductIds.Contains(productId) Then
             Else
                 errMsg = "No matching orderlines"
                 Return False
             End If
 
         ElseIf Not Registry.AppReg(_SysArgs).OverrideStrictDespatchModeForTransfers OrElse Order.OrderTypeId <> 2 Then
-            If Not validProductIds.Contains(productId) Then
+            If _strictValidation AndAlso Not validProductIds.Contains(productId) Then
                 errMsg = "No matching orderlines"
                 Return False
             End If

@@ -224,7 +224,7 @@ Public Class OrderPalletValidatorCommon
                 Dim despatched As Decimal
                 Dim pallets As Decimal
                 If CBool(lineData("FillByWeight")) Then
-                    despatched = CDec(issueLines.Sum(Function(x) x.NzInt("DespatchedWeight")))
+                    despatched = CDec(issueLines.Sum(Function(x) x.NzDec("DespatchedWeight")))
                     pallets = grouping.Sum(Function(x) x.NzDec("PackWeight"))
                 Else
                     despatched = CDec(issueLines.Sum(Function(x) x.NzInt("DespatchedPacks")))

@@ -337,7 +337,7 @@ Partial Public Class OrderVersion
     ''' rolls back the transaction.
     ''' </summary>
     Public Function CreateOrderVersion(ByVal orderId As Integer, ByRef errmsg As String, Optional ByVal importFile As Boolean = False) As OrderVersion
-        Dim cn As DbConnection
+        Dim cn As DbConnection = Nothing
         Dim tn As DbTransaction = Nothing
 
         Try
@@ -428,6 +428,10 @@ Partial Public Class OrderVersion
                 tn.Rollback()
             End If
             Return Nothing
+        Finally
+            If cn IsNot Nothing Then
+                cn.Dispose()
+            End If
         End Try
     End Function
 
@@ -455,8 +459,8 @@ Partial Public Class OrderVersion
             End Using
 
         Catch ex As Exception
-            ' Any query failure gives 1, so GetNextVersionNumber then returns 2.
-            result = 1
+            ' Any query failure is passed on to the caller.
+            Throw
         End Try
         Return result
     End Function

@@ -63,7 +63,7 @@ Public Class OriginalPalletNumberHelper
 
                 ' add original data or adjust for split pallets
                 If Not OriginalPallets Is Nothing Then
-                    Dim weight = OriginalPallets.Sum(Function(dr) CInt(dr.Item("Weight")))
+                    Dim weight = OriginalPallets.Sum(Function(dr) CDec(dr.Item("Weight")))
                     Dim quantity = OriginalPallets.Sum(Function(dr) CInt(dr.Item("Quantity")))
 
                     ' get original values
@@ -72,8 +72,11 @@ Public Class OriginalPalletNumberHelper
                     Dim alternatePalletNumber = OriginalPallets.First.Item("SourceAlternatePalletNumber")
 
                     ' add or update fields for original values
+                    ' A row whose own pallet is an origin keeps its Weight and Quantity: the totals
+                    ' above cover only the pallets made from it, not the packs it still holds.
+                    Dim rowIsOrigin As Boolean = palletIdsFromResultSet.Contains(currentPalletId)
                     For Each kp In valueFieldDict
-                        ' Weight and Quantity keys have no case here and are ignored.
+                        ' Weight and Quantity keys receive the totals summed over the pallets sharing this origin.
                         Select Case kp.Key
                             Case ValueFields.PalletNumber
                                 dt.Rows(i).Item(kp.Value) = palletNumber
@@ -81,6 +84,10 @@ Public Class OriginalPalletNumberHelper
                                 dt.Rows(i).Item(kp.Value) = fullPalletNumber
                             Case ValueFields.AlternatePalletNumber
                                 dt.Rows(i).Item(kp.Value) = alternatePalletNumber
+                            Case ValueFields.Weight
+                                If Not rowIsOrigin Then dt.Rows(i).Item(kp.Value) = weight
+                            Case ValueFields.Quantity
+                                If Not rowIsOrigin Then dt.Rows(i).Item(kp.Value) = quantity
                         End Select
                     Next
 

@@ -452,6 +452,12 @@ Partial Public Class Pack
                             End If
                             .Weight = newPackWeight
                         End If
+                    Else
+                        newPackWeight = currentPack.Weight + weightToAdd
+                        If newPackWeight = 0 Then
+                            packsToDelete.Add(currentPack)
+                        End If
+                        .Weight = newPackWeight
                     End If
                 Else
                     ' weightToAdd may be negative to reduce the pack; the same zero-total

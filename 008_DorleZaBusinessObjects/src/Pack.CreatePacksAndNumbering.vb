@@ -69,7 +69,7 @@ Partial Public Class Pack
             ret.Add(New ValidateRecordResult("FieldPackQualityId", "Field Quality must be specified."))
         End If
         If Me.PrintingStationAreaId = 0 Then
-            ret.Add(New ValidateRecordResult("FieldPackQualityId", "Printing Station Area must be specified."))
+            ret.Add(New ValidateRecordResult("PrintingStationAreaId", "Printing Station Area must be specified."))
         End If
         Return ret
     End Function
@@ -156,10 +156,22 @@ Partial Public Class Pack
                 System.Threading.Thread.Sleep(500)
                 ' A fresh transaction is begun on the same open connection for the next attempt.
                 ' Failure paths that reach here through the checks above have already rolled back.
-                Transaction = connection.BeginTransaction(System.Data.IsolationLevel.RepeatableRead)
+                Try
+                    Transaction.Rollback()
+                Catch
+                End Try
+                Try
+                    Transaction = connection.BeginTransaction(System.Data.IsolationLevel.RepeatableRead)
+                Catch
+                    Transaction.Dispose()
+                    connection.Dispose()
+                    Throw
+                End Try
             End Try
             retialiCount += 1
             If retialiCount > loopCount Then
+                Transaction.Dispose()
+                connection.Dispose()
                 Throw New ApplicationException("Unable to retrieve and Write")
             End If
         End While

@@ -296,7 +296,8 @@ Partial Public Class PackJob
         For Each indicator As PackJobPalletIndicator In copyFromPackJob.PackJobPalletIndicators
             indicator.Clone()
             indicator.PackJobId = CInt(newPackJob.ID)
-            indicator.SaveRecord()
+            result = indicator.SaveRecord()
+            If result.Result <> IMethodResult.MethodResultStatus.Success Then Throw New Exception(result.ErrorMessage)
         Next
 
         'Copy children (Pack Job To Printing Station Areas).
@@ -358,7 +359,7 @@ Partial Public Class PackJob
         reg = Nothing
 
         If Me.DisplayUntilDate = Torvovia.Interfaces.Constants.EmptyDateValue Then returnList.Add(New ValidateRecordResult("DisplayUntilDate", "Display Until Date must be specified."))
-        If Me.GraderId = 0 Then returnList.Add(New ValidateRecordResult("LabelTypeID", "Grader must be specified."))
+        If Me.GraderId = 0 Then returnList.Add(New ValidateRecordResult("GraderId", "Grader must be specified."))
         If Me.PalletiseModeId = 0 Then
             returnList.Add(New ValidateRecordResult("PalletiseModeId", "Palletise Mode must be specified."))
         End If

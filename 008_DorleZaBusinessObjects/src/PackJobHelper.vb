@@ -193,8 +193,11 @@ Public Class PackJobHelper
         ' On LostRecord the job is reopened by Id and saved once more. If that save also fails,
         ' the method throws.
         If result.Result = IMethodResult.MethodResultStatus.LostRecord Then
-            JobObject.OpenRecord(Id)
-            result = JobObject.SaveRecord
+            result = JobObject.OpenRecord(Id)
+            If result.Result = IMethodResult.MethodResultStatus.Success Then
+                _busObjJobHelper("GraderId") = GraderId
+                result = JobObject.SaveRecord
+            End If
         End If
 
         If result.Result <> IMethodResult.MethodResultStatus.Success Then Throw New Exception(result.ErrorMessage)
@@ -293,7 +296,7 @@ Public Class PackJobHelper
 
             ' get the current packJobLite Details
             Dim packrun = New Packrun(sysArgs)
-            result = packrun.OpenRecord(copiedPackrunId)
+            result = packrun.OpenRecord(If(mode = Mode.Template, packrunId, copiedPackrunId))
             If result.Result <> IMethodResult.MethodResultStatus.Success Then Throw New Exception(result.ErrorMessage)
 
             Select Case mode

@@ -1712,7 +1712,9 @@ Public Class PackagingMaterialInventory
                     tagIds.Add(tagId.ToString())
                 End If
             Next
-            sold = String.Format(" PackagingMaterialInventory.PackagingMaterialInventoryId in (SELECT PackagingMaterialInventory.PackagingMaterialInventoryId FROM PackagingMaterialInventory INNER JOIN PackagingMaterial ON PackagingMaterialInventory.PackagingMaterialId = PackagingMaterial.PackagingMaterialId INNER JOIN PackagingMaterialToPackagingTag ON PackagingMaterial.PackagingMaterialId = PackagingMaterialToPackagingTag.PackagingMaterialId INNER JOIN IdentifyingTag ON PackagingMaterialToPackagingTag.IdentifyingTagId = IdentifyingTag.IdentifyingTagId Where IdentifyingTag.IdentifyingTagId in ({0}))", String.Join(",", tagIds))
+            If tagIds.Count > 0 Then
+                sold = String.Format(" PackagingMaterialInventory.PackagingMaterialInventoryId in (SELECT PackagingMaterialInventory.PackagingMaterialInventoryId FROM PackagingMaterialInventory INNER JOIN PackagingMaterial ON PackagingMaterialInventory.PackagingMaterialId = PackagingMaterial.PackagingMaterialId INNER JOIN PackagingMaterialToPackagingTag ON PackagingMaterial.PackagingMaterialId = PackagingMaterialToPackagingTag.PackagingMaterialId INNER JOIN IdentifyingTag ON PackagingMaterialToPackagingTag.IdentifyingTagId = IdentifyingTag.IdentifyingTagId Where IdentifyingTag.IdentifyingTagId in ({0}))", String.Join(",", tagIds))
+            End If
         End If
 
         Dim sWhere As String = Data.CreateWhereFromArrayList(filterArgs)

@@ -12,14 +12,15 @@ Public MustInherit Class BaseTcpListenerPrintingRequestService
     Public Property ListenPort As Integer
 
     ''' <summary>
-    ''' Nothing here ever resets this to False, so after StopListener a later StartListener returns
-    ''' without listening.
+    ''' StartListener() resets this to False. The shared StartListener(parent) returns without
+    ''' listening while it is True.
     ''' </summary>
     Private Property StopListening As Boolean = False
     Private Property CurrentListener As TcpListener
     Private Property CurrentWorker As Socket
 
     Public Sub StartListener()
+        StopListening = False
         StartListener(Me)
     End Sub
 
@@ -95,10 +96,19 @@ Public MustInherit Class BaseTcpListenerPrintingRequestService
             Return
         End If
 
-        Dim handler As Socket = listener.EndAcceptSocket(ar)
+        ' After StopListener and a new StartListener, the stopped listener's pending accept can
+        ' end here with StopListening False again. listener is then the new listener or Nothing
+        ' and the accept fails, so that callback is dropped instead of throwing on the pool thread.
+        Dim handler As Socket
+        Try
+            handler = listener.EndAcceptSocket(ar)
+        Catch ex As Exception
+            Return
+        End Try
 
         ' Create the state object for the async receive.
         state.workSocket = handler
+        state.receiveSocket = handler
         ' Only one receive is started per connection, and the socket is closed after it, so bytes
         ' beyond that first read are never read.
         handler.BeginReceive(state.buffer, 0, StateObject.BufferSize, SocketFlags.None, New AsyncCallback(AddressOf ReadCallback), state)
@@ -106,7 +116,7 @@ Public MustInherit Class BaseTcpListenerPrintingRequestService
         ' Set Back to listen for another connection, as I have a feeling that only one listenter logic can be used.
         Dim newState As StateObject = New StateObject(state.Parent)
         newState.listenSocket = listener
-        listener.BeginAcceptTcpClient(New AsyncCallback(AddressOf AcceptCallback), newState)
+        listener.BeginAcceptSocket(New AsyncCallback(AddressOf AcceptCallback), newState)
     End Sub
 
     Public Shared Sub ReadCallback(ByVal ar As IAsyncResult)
@@ -115,7 +125,7 @@ Public MustInherit Class BaseTcpListenerPrintingRequestService
         ' Retrieve the state object and the handler socket
         ' From the asynchronous state object.
         Dim state As StateObject = DirectCast(ar.AsyncState, StateObject)
-        Dim handler As Socket = state.workSocket
+        Dim handler As Socket = state.receiveSocket
 
         If (state.Parent.StopListening) Then
             Return
@@ -126,9 +136,9 @@ Public MustInherit Class BaseTcpListenerPrintingRequestService
         Try
             bytesRead = handler.EndReceive(ar)
         Catch ex As Exception
-            ' A receive error clears the shared worker and closes this socket. Close errors are
-            ' ignored.
-            CloseStateObject(state)
+            ' A receive error clears the shared worker only when it is this socket, and closes this
+            ' socket. Close errors are ignored.
+            If state.workSocket Is handler Then CloseStateObject(state)
             state = Nothing
             If handler IsNot Nothing Then
                 Try
@@ -192,7 +202,10 @@ Public MustInherit Class BaseTcpListenerPrintingRequestService
         ' Retrieve the socket from the state object.
         Dim handler As Socket = DirectCast(ar.AsyncState, Socket)
         ' Complete sending the data to the remote device.
-        handler.EndSend(ar)
+        Try
+            handler.EndSend(ar)
+        Catch ex As Exception
+        End Try
     End Sub
 
     ''' <summary>
@@ -235,6 +248,8 @@ Public MustInherit Class BaseTcpListenerPrintingRequestService
         Public buffer() As Byte = New Byte(BufferSize) {}
         ' Received data string.
         Public msgBuffer As String
+        ' Socket this receive was started on.
+        Public receiveSocket As Socket
 
         Public Sub New(parent As BaseTcpListenerPrintingRequestService)
             Me.Parent = parent

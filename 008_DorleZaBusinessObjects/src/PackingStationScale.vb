@@ -42,15 +42,15 @@ Public Class PackingStationScale
 
       If String.IsNullOrEmpty(value) = True Then
         Return Result
-      ElseIf Len(value) = 0 Then
+      ElseIf Len(value) < 14 Then
         Return Result
       Else
         ' Zero-based start 7, length 7: "abcdefg0012.50" gives "0012.50", which becomes 12.5.
         value = value.Substring(7, 7)
-        If IsNumeric(value) = False Then
+        Dim Weight As Double
+        If Double.TryParse(value, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, Weight) = False Then
           Return Result
         End If
-        Dim Weight As Double = CDbl(value)
         Result.Weight = Weight
         Result.Valid = True
       End If

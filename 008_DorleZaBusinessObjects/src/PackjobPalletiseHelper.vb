@@ -198,13 +198,14 @@ Public Class PackjobPalletiseHelper
         Dim createdPackNumbers As New List(Of String)
         Dim createdPalletIds As New List(Of Integer)
         Dim createdPalletMap As New Dictionary(Of String, IEnumerable(Of Integer))
-        CreateAndPalletisePacks(sysArgs,
+        Dim mr As IMethodResult = CreateAndPalletisePacks(sysArgs,
                                New List(Of String) From {palletBO.LookupField},
                                 createdPalletIds,
                                createdPackNumbers,
                                 fillWith,
                                packJob, weight, Nothing, createdPalletMap, True
                                )
+        If mr.Result <> MethodResultStatus.Success Then Throw New Exception(mr.ErrorMessage)
         Return createdPackNumbers
     End Function
 
@@ -314,6 +315,7 @@ Public Class PackjobPalletiseHelper
                 .LabelTypeId = lt.LabelTypeId
                 mr = .SaveRecord()
                 If mr.Result <> MethodResultStatus.Success Then Throw New Exception(mr.ErrorMessage)
+                packjobId = .ID
                 If printingStationId > 0 Then
                     Dim packJobPS As New PackJobToPrintingStationArea(sysargs)
                     For Each item In packJobPS.ListAsPackJobToPrintingStationAreasByPrintingStationAreaId(printingStationId, Now)

@@ -238,8 +238,8 @@ Partial Public Class Packrun
 
 			Return returnIds
 		Catch ex As Exception
-			' The thrown message is whatever errMsg held when passed in.
-			Throw New ApplicationException(errMsg)
+			' The thrown message is errMsg as passed in, or the original message when errMsg is empty.
+			Throw New ApplicationException(If(String.IsNullOrEmpty(errMsg), ex.Message, errMsg), ex)
 		End Try
 	End Function
 

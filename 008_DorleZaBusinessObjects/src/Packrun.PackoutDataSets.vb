@@ -25,8 +25,8 @@ Partial Public Class Packrun
         If graderId > 0 Then andClause = " AND graderId = @graderId"
         ' The inner query takes the latest start time among current runs for the facility, and
         ' for the grader when one is given. The outer query returns the run holding that start
-        ' time.
-        Dim szSQL = "select distinct packrunid from packrun where startdatetime = (select  max(startdatetime) from packrun inner join packruntograder on packruntograder.packrunid = packrun.packrunid where facilityid = @FacilityId AND packrunstatusid = @packrunstatusid" + andClause + ")"
+        ' time at the same facility and status, and on the grader when one is given.
+        Dim szSQL = "select distinct packrun.packrunid from packrun inner join packruntograder on packruntograder.packrunid = packrun.packrunid where facilityid = @FacilityId AND packrunstatusid = @packrunstatusid" + andClause + " AND startdatetime = (select  max(startdatetime) from packrun inner join packruntograder on packruntograder.packrunid = packrun.packrunid where facilityid = @FacilityId AND packrunstatusid = @packrunstatusid" + andClause + ")"
         With CType(Me.mSysArgs, Torvovia.Core.SystemArguments).Db
             Try
                 Dim cmd As System.Data.Common.DbCommand = .GetSqlStringCommand(szSQL)
@@ -325,11 +325,11 @@ WHERE PackrunId = @PackrunId"
 
         Dim cmdArgs As New List(Of IFilterParameter)
         cmdArgs.Add(New Torvovia.Core.FilterParameter("BatchId", DbType.Int32, batchId))
-        ' The two bounds are strict. A run starting exactly at 00:00:00 or during 23:59:59 of
-        ' the day falls outside the window. Any time of day in dtDate gives the same window
+        ' The window runs from midnight, inclusive, to the next midnight, exclusive, so every
+        ' start time on the day falls inside it. Any time of day in dtDate gives the same window
         ' for that calendar day.
-        cmdArgs.Add(New Torvovia.Core.FilterParameter(Packrun.TABLE_NAME, "StartDateTime", DbType.DateTime, New Date(dtDate.Year, dtDate.Month, dtDate.Day, 0, 0, 0), ">", "Date1"))
-        cmdArgs.Add(New Torvovia.Core.FilterParameter(Packrun.TABLE_NAME, "StartDateTime", DbType.DateTime, New Date(dtDate.Year, dtDate.Month, dtDate.Day, 23, 59, 59), "<", "Date2"))
+        cmdArgs.Add(New Torvovia.Core.FilterParameter(Packrun.TABLE_NAME, "StartDateTime", DbType.DateTime, New Date(dtDate.Year, dtDate.Month, dtDate.Day, 0, 0, 0), ">=", "Date1"))
+        cmdArgs.Add(New Torvovia.Core.FilterParameter(Packrun.TABLE_NAME, "StartDateTime", DbType.DateTime, New Date(dtDate.Year, dtDate.Month, dtDate.Day, 0, 0, 0).AddDays(1), "<", "Date2"))
         cmdArgs.Add(New Torvovia.Core.FilterParameter(Packrun.TABLE_NAME, "PackrunID", DbType.Int32, nPackrunID, "<>"))
         ' Single crop job card runs are never treated as duplicates, and the run being checked
         ' is excluded by its own ID.
@@ -347,16 +347,15 @@ WHERE PackrunId = @PackrunId"
                 "  GROUP BY Packrun.PackrunId")
 
                 tbl = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, cmd)
-                ' A run counts as a duplicate only when more than one of the given graders
-                ' joins to it. A run on the same batch and day sharing just one grader gives a
-                ' count of 1 and is not flagged.
-                isDuplicate = (tbl.AsEnumerable.Any(Function(r) r.NzInt("count") > 1))
+                ' A run counts as a duplicate when at least one of the given graders joins to
+                ' it on the same batch and day.
+                isDuplicate = (tbl.AsEnumerable.Any(Function(r) r.NzInt("count") > 0))
             End Using
 
             If Not isDuplicate Then Return False
 
             ' Each grouped row already has a count of at least 1, so this lists the IDs of
-            ' every run found, not only those over the threshold. It writes run IDs, not run
+            ' every run found. It writes run IDs, not run
             ' codes, into the ByRef argument, replacing whatever the caller passed in.
             szPackrunCode = String.Join(",", tbl.AsEnumerable.Where(Function(dr) dr.NzInt("count") > 0).Select(Function(dr) dr("PackrunId")))
             Return True

@@ -81,6 +81,11 @@ Partial Public Class Packrun
             parameters.Add(New FilterParameter(ClassNameToText, "FacilityId", DbType.Int32, facilityid, "="))
         End If
 
+        ' Add parameters to search for packrun code
+        If Not (String.IsNullOrEmpty(packrunCode)) Then
+            parameters.Add(New FilterParameter(ClassNameToText, "PackrunCode", DbType.String, String.Format("%{0}%", packrunCode), "LIKE"))
+        End If
+
         ' Add parameters to search for grader code
         If Not (String.IsNullOrEmpty(graderCode)) Then
             ' The value is wrapped in % on both sides, so it matches any grader code that contains

@@ -348,7 +348,7 @@ Partial Public Class Packrun
             "PackrunID" & vbCrLf &
             "), cte_TippedTotals AS (" & vbCrLf &
             "SELECT" & vbCrLf &
-            "COUNT(Pack.PackID) * TCE AS TippedTces," & vbCrLf &
+            "SUM(TCE) AS TippedTces," & vbCrLf &
             "Packrun.PackrunId" & vbCrLf &
             "FROM" & vbCrLf &
             "Pack" & vbCrLf &
@@ -361,11 +361,10 @@ Partial Public Class Packrun
             "WHERE" & vbCrLf &
             "Packrun.PackrunID = @PackrunId" & vbCrLf &
             "GROUP BY" & vbCrLf &
-            "Packrun.PackrunId," & vbCrLf &
-            "TCE" & vbCrLf &
+            "Packrun.PackrunId" & vbCrLf &
             "), cte_AllocatedTotals AS (" & vbCrLf &
             "SELECT" & vbCrLf &
-            "COUNT(Pack.PackID) * TCE AS AllocatedTces," & vbCrLf &
+            "SUM(TCE) AS AllocatedTces," & vbCrLf &
             "Packrun.PackrunId" & vbCrLf &
             "FROM" & vbCrLf &
             "Pack" & vbCrLf &
@@ -379,8 +378,7 @@ Partial Public Class Packrun
             "Packrun.PackrunID = @PackrunId AND" & vbCrLf &
             "Pallet.TippedPackrunId <= 0" & vbCrLf &
             "GROUP BY" & vbCrLf &
-            "Packrun.PackrunId," & vbCrLf &
-            "TCE" & vbCrLf &
+            "Packrun.PackrunId" & vbCrLf &
             ")" & vbCrLf &
             vbCrLf &
             "SELECT" & vbCrLf &

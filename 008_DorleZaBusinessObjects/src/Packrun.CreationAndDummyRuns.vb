@@ -98,7 +98,10 @@ Partial Public Class Packrun
 				'	Write in planning detail from plan if supplied
 				Dim plan As New ProductionPlan(mSysArgs, tran)
 				If planId > 0 Then
-					plan.OpenRecord(planId)
+					mr = plan.OpenRecord(planId)
+					If mr.Result <> IMethodResult.MethodResultStatus.Successful Then
+						Throw New Exception(String.Format("Could not open production plan record: {0}", mr.ErrorMessage))
+					End If
 				End If
 
 				'	Write the grader/packrun records

@@ -201,13 +201,20 @@ Partial Public Class Packrun
 
 
                     ' When customer groups are not kept per pack job, every pack job follows
-                    ' the packrun. All of them are saved once any one differs.
+                    ' the packrun. All of them are saved once any one differs. A pack job that
+                    ' cannot be saved does not stop the others. The packrun row is already
+                    ' written, so the first such failure is returned only after the packrun's
+                    ' notification and broadcast below have been sent.
+                    Dim packJobFailure As IMethodResult = Nothing
                     If Not Registry.AppReg(mSysArgs).CustomerGroupByPackjob Then
                         If Me.PackJobs.Count > 0 Then
                             If Me.PackJobs.Where(Function(pj) pj.CustomerGroupId <> Me.CustomerGroupId).Count > 0 Then
                                 For Each testpackjob In PackJobs
                                     testpackjob.CustomerGroupId = CustomerGroupId
-                                    testpackjob.SaveRecord()
+                                    Dim pjResult As IMethodResult = testpackjob.SaveRecord()
+                                    If pjResult.Result <> IMethodResult.MethodResultStatus.eRecordSaved AndAlso pjResult.Result <> IMethodResult.MethodResultStatus.eNoChanges AndAlso packJobFailure Is Nothing Then
+                                        packJobFailure = pjResult
+                                    End If
                                 Next
                             End If
                         End If
@@ -223,6 +230,7 @@ Partial Public Class Packrun
                     OldId = ID
                     mbIsNew = False
                     mthdResult.Result = IMethodResult.MethodResultStatus.eRecordSaved
+                    If packJobFailure IsNot Nothing Then mthdResult = packJobFailure
                 Catch ex As Exception
                     ' Any exception, including a failed code lookup, is returned as a result
                     ' rather than thrown.

@@ -501,14 +501,14 @@ Partial Public Class PackrunInvoiceThroughputLine
 #Region " Related Records "
 
     ''' <summary>
-    ''' This line's CreatedDateTime is passed as the deletedDate bound, so components with a
-    ''' DeletedDate on or after this line's creation time are listed. Each read runs a fresh
+    ''' This line's DeletedDate is passed as the deletedDate bound, so components with a
+    ''' DeletedDate on or after this line's own DeletedDate are listed. Each read runs a fresh
     ''' query and nothing is cached.
     ''' </summary>
     Public ReadOnly Property PackrunInvoiceThroughputLineComponents() As System.Collections.Generic.List(Of PackrunInvoiceThroughputLineComponent)
         Get
             Dim tableClass As New PackrunInvoiceThroughputLineComponent(mSysArgs, mDbTransaction)
-            Return tableClass.ListAsPackrunInvoiceThroughputLineComponentsByPackrunInvoiceThroughputLineId(CType(ID, Integer), CreatedDateTime)
+            Return tableClass.ListAsPackrunInvoiceThroughputLineComponentsByPackrunInvoiceThroughputLineId(CType(ID, Integer), DeletedDate)
         End Get
     End Property
 

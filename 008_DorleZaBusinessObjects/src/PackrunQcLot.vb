@@ -388,13 +388,13 @@ Public Class PackrunQcLot
 
     ''' <summary>
     ''' A new list is queried on every read, and ExcludedMarketsString reads it again each time.
-    ''' Pass the lot's CreatedDateTime through unchanged if this call is altered.
+    ''' Only market links that are not deleted as of now are returned.
     ''' </summary>
     Public ReadOnly Property PackrunQcLotMarkets() As List(Of PackrunQcLotMarket)
         Get
             Dim packrunQcLotMarketRecord = New PackrunQcLotMarket(mSysArgs, mDbTransaction)
 
-            Return packrunQcLotMarketRecord.ListAsPackrunQcLotMarketsByPackrunQcLotId(ID, CreatedDateTime)
+            Return packrunQcLotMarketRecord.ListAsPackrunQcLotMarketsByPackrunQcLotId(ID, Date.Now)
 
         End Get
 
@@ -1604,7 +1604,7 @@ Public Class PackrunQcLot
                     .AddNew()
                     .PackrunId = run.ID
                     .LotNumber = nextLotNo
-                    .StartDateTime = run.StartDateTime
+                    .StartDateTime = Now
                     .SampleSize = 0
                     .Active = False
                     lotResult = .SaveRecord()
@@ -1940,8 +1940,8 @@ Public Class PackrunQcLot
                 End Using
 
             Catch ex As Exception
-                ' Any error, including mSysArgs not being a SystemArguments, reads as 0 units.
-                Return 0
+                ' Any error, including mSysArgs not being a SystemArguments, is passed to the caller.
+                Throw
             End Try
 
         End Get

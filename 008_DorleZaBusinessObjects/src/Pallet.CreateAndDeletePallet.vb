@@ -96,6 +96,10 @@ Partial Public Class Pallet
                         numberTran.Commit()
                         numberSaved = True
                     Catch ex As Exception
+                        Try
+                            numberTran.Rollback()
+                        Catch
+                        End Try
                         Threading.Thread.Sleep(500)
                         numberTran = numberConn.BeginTransaction(IsolationLevel.RepeatableRead)
                     End Try
@@ -105,7 +109,7 @@ Partial Public Class Pallet
                     End If
                 End While
                 numberConn.Close()
-                If errmsg.Length > 0 Then
+                If Not numberSaved Then
                     Throw New Exception(errmsg)
                 End If
                 palletNumber = newPalletNumber
@@ -158,6 +162,7 @@ Partial Public Class Pallet
                     MyDbTransaction.Rollback()
                 End If
             End If
+            mSysArgs.ObjectEvents.CacheDrop()
             errmsg = ex.Message
             Return False
         Catch ex As Exception
@@ -171,7 +176,10 @@ Partial Public Class Pallet
             errmsg = ex.Message
             Return False
         Finally
-            ' Only the connection opened here for the pallet transaction is closed here.
+            If numberConn IsNot Nothing Then
+                numberConn.Close()
+            End If
+            ' The pallet connection is closed here only when it was opened here.
             If conn IsNot Nothing Then
                 If ownTransaction Then
                     conn.Close()

@@ -566,7 +566,7 @@ Imports Torvovia.Interfaces
 
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         Dim myValidateErrors As New List(Of IValidateRecordResult)
-        If Me.LocationRowId = 0 Then
+        If Me.LocationRowId = 0 OrElse Me.LocationRowId = -1 Then
             myValidateErrors.Add(New ValidateRecordResult(LocationRowToLocationHeightRacking.DISPLAY_FIELDNAME, "Location Row must be specified."))
         End If
         If Me.LocationHeightRackingId = 0 Then
@@ -671,7 +671,7 @@ Imports Torvovia.Interfaces
             End If
             Return New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
         Catch ex As Exception
-            ' A SqlException with this error code is reported through the foreign-key message
+            ' A SqlException with this error number is reported through the foreign-key message
             ' builder. Every other failure gets the generic message with the exception text.
             If TypeOf (ex) Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then
                 ' https://support.microsoft.com/en-us/kb/306269

@@ -413,6 +413,7 @@ Public Class LocationRowType
                         Dim listValue As Integer = checkedValues(i)
                         ' does record exist ... only add new if not
                         .ClearFilterParameters()
+                        .ID() = listValue
 
                         If RecordExists(filterArgs) = False Then
                             AddNew()

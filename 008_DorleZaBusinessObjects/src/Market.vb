@@ -485,6 +485,7 @@ Public Class Market
 			For i As Integer = 0 To checkedValues.Length - 1
 				iPk = checkedValues(i)
 				.ClearFilterParameters()
+				.Id = iPk
 				If Not RecordExists(filterArgs) Then
 					AddNew()
 					stepResult = SaveRecord(False)

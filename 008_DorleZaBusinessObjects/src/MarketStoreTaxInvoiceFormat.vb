@@ -541,7 +541,7 @@ Public Class MarketStoreTaxInvoiceFormat
 					'**
 					'***************************************************************************************
 					Try
-						Dim dbCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
+						Using dbCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
 
 						' The update's WHERE clause also matches on ConcurTimeStamp, so zero
 						' rows affected means another user saved the row after it was loaded.
@@ -568,6 +568,7 @@ Public Class MarketStoreTaxInvoiceFormat
 						Me.OldId = ID
 						mbIsNew = False
 						result.Result = IMethodResult.MethodResultStatus.Successful
+						End Using
 
 					Catch ex As Exception
 						' Any exception becomes an error result instead of propagating to the

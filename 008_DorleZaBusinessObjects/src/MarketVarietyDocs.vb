@@ -1011,9 +1011,13 @@ Public Class MarketVarietyDocs
                             For iLoop As Integer = 0 To checkedValues.Length - 1
                                 Dim Id As Integer = CInt(checkedValues(iLoop))
                                 .ClearFilterParameters()
+                                .VarietyId("=") = varietyId
+                                .MarketId("=") = Id
 
                                 If Not RecordExists(filterArgs) Then
                                     AddNew()
+                                    Me.VarietyId = varietyId
+                                    Me.MarketId = Id
 
                                     retVal = SaveRecord(False)
                                     If retVal.Result <> IMethodResult.MethodResultStatus.Success Then Return retVal
@@ -1023,7 +1027,8 @@ Public Class MarketVarietyDocs
                             For iLoop As Integer = 0 To unCheckedValues.Length - 1
                                 Dim Id As Integer = CInt(unCheckedValues(iLoop))
                                 .ClearFilterParameters()
-                                .Id("=") = Id
+                                .VarietyId("=") = varietyId
+                                .MarketId("=") = Id
                                 If RecordExists(filterArgs) Then
                                     ' EnforceDelete stays True on this instance after the call,
                                     ' which also changes GetDeleteFilterArguments for later

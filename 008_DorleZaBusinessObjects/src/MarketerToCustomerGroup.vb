@@ -1071,11 +1071,11 @@ Public Class MarketerToCustomerGroup
         Dim result As New List(Of IValidateRecordResult)
 
         'Make sure the .MarketerId has been filled
-        If MarketerId = 0 Then result.Add(New ValidateRecordResult(FieldNames.MarketerId,
+        If MarketerId <= 0 Then result.Add(New ValidateRecordResult(FieldNames.MarketerId,
             "Marketer must be specified."))
 
         'Make sure the .CustomerGroupId has been filled
-        If CustomerGroupId = 0 Then result.Add(New ValidateRecordResult(FieldNames.CustomerGroupId,
+        If CustomerGroupId <= 0 Then result.Add(New ValidateRecordResult(FieldNames.CustomerGroupId,
             "Customer Group must be specified."))
 
         'Make sure the [VendorNumber] has been filled

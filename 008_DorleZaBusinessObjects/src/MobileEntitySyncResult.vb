@@ -508,6 +508,7 @@ Public Class MobileEntitySyncResult
                     For q As Integer = 0 To checkedValues.Length - 1
                         Dim entityId As Integer = CInt(checkedValues(q))
                         .ClearFilterParameters()
+                        .Id = entityId
                         If Not RecordExists(theArgs) Then
                             AddNew()
 
@@ -752,7 +753,7 @@ Public Class MobileEntitySyncResult
                     Return New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
 
                 Catch ex As Exception
-                    ' A SqlException carrying this error code is reported with the message
+                    ' A SqlException carrying this error number is reported with the message
                     ' from CoreApplication.CreateForeignKeyConstraintErrorMessage. Every other
                     ' exception gets the generic text below.
                     If TypeOf ex Is SqlClient.SqlException Then

@@ -551,6 +551,7 @@ Public Class OfflineReceiptSyncError
                     For idx = 0 To checkedValues.Length - 1
                         recordId = CInt(checkedValues(idx))
                         .ClearFilterParameters()
+                        .Id = recordId
 
                         '  Add the missing records
                         If RecordExists(filterArgs) = False Then

@@ -1410,7 +1410,7 @@ Public Class OnlineBankingCode
                 End If
                 Return New MethodResult(MethodResultStatus.Success)
             Catch ex As Exception
-                ' SQL exceptions with this error code are reported with the foreign-key text built
+                ' SQL exceptions with this error number are reported with the foreign-key text built
                 ' by CoreApplication. Every other exception gets the general delete error text,
                 ' and in both cases the exception is returned, not thrown.
                 If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then

@@ -654,6 +654,7 @@ Public Class OperationalCostCharacteristic
             For i = 0 To checkedValues.Length - 1
                 Dim checkedId As Integer = CInt(checkedValues(i))
                 .ClearFilterParameters()
+                .Id = checkedId
                 If Not RecordExists(aFilterArguments) Then
                     AddNew()
 

@@ -60,8 +60,8 @@ Public Class OperationalCostTemplateLine
 #End Region
 
     ''' <summary>
-    ''' The query runs again on every read. Any exception is swallowed into an empty list, so a
-    ''' failed query looks the same as a line with no characteristics.
+    ''' The query runs again on every read. Any exception is passed on to the caller, so a
+    ''' failed query is not mistaken for a line with no characteristics.
     ''' </summary>
     Public ReadOnly Property Characteristics As IEnumerable(Of OperationalCostCharacteristic)
         Get
@@ -76,7 +76,7 @@ Public Class OperationalCostTemplateLine
                     Return cc.ListAsOperationalCostCharacteristicsWithProperties(fa, {OperationalCostCharacteristic.FieldNames.FromDate, OperationalCostCharacteristic.FieldNames.ToDate, OperationalCostCharacteristic.FieldNames.CharacteristicTypeId, OperationalCostCharacteristic.FieldNames.CharacteristicValue})
                 End With
             Catch ex As Exception
-                Return New List(Of OperationalCostCharacteristic)
+                Throw
             End Try
         End Get
     End Property
@@ -1674,7 +1674,8 @@ Public Class OperationalCostTemplateLine
 
     Public Function GetBusinessObject(objectId As Integer) As BaseBusinessClass Implements ICharacteristicParent.GetBusinessObject
         Dim businessObject As New OperationalCostTemplateLine(mSysArgs, mDbTransaction)
-        businessObject.OpenRecord(objectId)
+        Dim result As IMethodResult = businessObject.OpenRecord(objectId)
+        If result.Result <> IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException("Unable to open " & businessObject.ClassNameAsWords & " record. " & result.ErrorMessage)
         Return businessObject
     End Function
 
@@ -1686,8 +1687,7 @@ Public Class OperationalCostTemplateLine
     End Property
 
     ''' <summary>
-    ''' Unlike Characteristics, this takes the id and deleted date from the caller and lets
-    ''' exceptions propagate.
+    ''' Unlike Characteristics, this takes the id and deleted date from the caller.
     ''' </summary>
     Public Function GetCharacteristics(value As Integer, deleted As Date) As IEnumerable(Of Interfaces.ICharacteristicValue) Implements Interfaces.ICharacteristicParent.GetCharacteristics
         Dim fa As New OperationalCostCharacteristic.FilterArguments

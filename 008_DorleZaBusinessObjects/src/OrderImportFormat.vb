@@ -480,6 +480,7 @@ Public Class OrderImportFormat
                     For i As Int32 = 0 To checkedValues.Length - 1
                         Dim Id As Int32 = CType(checkedValues(i), Int32)
                         .ClearFilterParameters()
+                        .Id() = Id
                         If Not RecordExists(f) Then
                             AddNew()
                             Dim saveResult As IMethodResult = SaveRecord(False)

@@ -500,9 +500,13 @@ Public Class OrderLinePalletIndicator
                 Dim iRecId As Integer = CInt(checkedValues(iIndex))
 
                 .ClearFilterParameters()
+                .OrderLineId("=") = iParentId
+                .PalletIndicatorId("=") = iRecId
                 If Me.RecordExists(filterArg) = False Then
                     'Add the item to the list since it doesn't exist
                     Me.AddNew()
+                    Me.OrderLineId = iParentId
+                    Me.PalletIndicatorId = iRecId
                     ' Each checked value is saved separately. The loop returns on the first
                     ' failure, and records already saved in it are not undone here.
                     Dim mrLine As IMethodResult = Me.SaveRecord(False)
@@ -517,7 +521,8 @@ Public Class OrderLinePalletIndicator
                 Dim iRecId As Integer = CInt(unCheckedValues(iIndex))
                 'Ensure the record is removed from the list
                 .ClearFilterParameters()
-                .Id("=") = iRecId
+                .OrderLineId("=") = iParentId
+                .PalletIndicatorId("=") = iRecId
                 If Me.RecordExists(filterArg) Then
                     ' EnforceDelete stays True on this instance after the loop, and DeleteRecord
                     ' reads it on later calls.

@@ -436,8 +436,12 @@ Public Class OrderMarketClearances
                     For nIndex As Integer = 0 To checkedValues.Length - 1
                         Dim childId As Integer = checkedValues(nIndex)
                         .ClearFilterParameters()
+                        .OrderId = myParentId
+                        .MarketId = childId
                         If Not RecordExists(filterArgs) Then
                             Me.AddNew()
+                            OrderId = myParentId
+                            MarketId = childId
                             Dim results As IMethodResult = Me.SaveRecord(False)
                             If results.Result <> IMethodResult.MethodResultStatus.Successful Then
                                 Return results
@@ -447,7 +451,8 @@ Public Class OrderMarketClearances
                     For nIndex As Integer = 0 To unCheckedValues.Length - 1
                         Dim childId As Integer = unCheckedValues(nIndex)
                         .ClearFilterParameters()
-                        .Id = childId
+                        .OrderId = myParentId
+                        .MarketId = childId
                         If RecordExists(filterArgs) = True Then
                             ' EnforceDelete stays True on this object after the loop and
                             ' affects later calls to DeleteRecord and

@@ -212,7 +212,7 @@ Public Class OrderStatus
         Get
             Dim clsOrder As Order = New Order(mSysArgs, mDbTransaction)
 
-            Return clsOrder.ListAsOrdersByOrderStatusId(CInt(ID), CreatedDateTime)
+            Return clsOrder.ListAsOrdersByOrderStatusId(CInt(ID), Date.Now)
 
         End Get
     End Property

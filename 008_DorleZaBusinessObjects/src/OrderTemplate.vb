@@ -846,6 +846,7 @@ Public Class OrderTemplate
                 For i As Integer = 0 To checkedValues.Length - 1
                     Dim id As Integer = CInt(checkedValues(i))
                     .ClearFilterParameters()
+                    .Id() = id
                     If Not RecordExists(fa) Then
                         AddNew()
                         result = SaveRecord(False)
@@ -2170,6 +2171,9 @@ WHERE OrderTemplateId = @OrderTemplateId and IsOrderedProduct = @IsOrderedProduc
             ' order already has before adding, so applying a template replaces the order's
             ' despatches and lines.
             Dim despatchId As Integer = CreateDespatchFromTemplate(order, errMsg, tran)
+            If despatchId = 0 Then
+                Throw New Exception("Unable to create despatch for template: " & errMsg)
+            End If
             result = PopulateOrderLinesFromTemplate(orderId, despatchId, errMsg, tran)
             If result.Result <> IMethodResult.MethodResultStatus.Success Then
                 Throw New Exception("Unable to create orderlines for template: " & result.ErrorMessage)

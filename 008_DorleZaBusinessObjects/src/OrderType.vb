@@ -681,7 +681,7 @@ Public Class OrderType
             myMeth = New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
-            ' SqlExceptions with this error code are reported through the foreign key message.
+            ' SqlExceptions with this error number are reported through the foreign key message.
             ' Any other failure gets the generic delete message.
             If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)

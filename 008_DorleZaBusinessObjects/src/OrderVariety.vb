@@ -734,7 +734,7 @@ Public Class OrderVariety
                     Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
                     If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                        ' A SqlException with this error code is reported through the foreign-key
+                        ' A SqlException with this error number is reported through the foreign-key
                         ' message builder. Every other failure gets the generic delete message.
                         If CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New Torvovia.Core.MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)

@@ -87,7 +87,7 @@ Partial Public Class Pack
 
                 ' A pallet held for adding packs fails the whole call, so no packs are created on
                 ' any pallet.
-                If thisPallet.IsOnHold(PalletIndicatorType.HoldTypes.HoldAddPacks) Then Throw New System.Exception(String.Format("Pallet is on hold, pallet indicator type must be removed to continue.", thisPallet.LookupField))
+                If thisPallet.IsOnHold(PalletIndicatorType.HoldTypes.HoldAddPacks) Then Throw New System.Exception(String.Format("Pallet {0} is on hold, pallet indicator type must be removed to continue.", thisPallet.LookupField))
 
                 ' When palletising, the map is keyed by pallet ID. Otherwise it is keyed by
                 ' tempPalletId, so only one pallet may be listed, because Dictionary.Add throws on
@@ -529,13 +529,13 @@ Partial Public Class Pack
             Return True
 
         Catch Ex As Exception
-            If noTran Then
+            If noTran AndAlso trans IsNot Nothing Then
                 trans.Rollback()
             End If
             errMsg = Ex.Message
             Return False
         Finally
-            If noTran Then
+            If noTran AndAlso conn IsNot Nothing Then
                 conn.Close()
             End If
         End Try

@@ -64,7 +64,7 @@ Partial Public Class Pack
         ' of 10 March with 14 days gives 24 March.
         .BestBeforeDate = packDate.AddDays(.Product.BestBeforeDays)
         .PalletId = -1
-        .PackStatusId = 2
+        .PackStatusId = packstatus
         .PackedOrderLineId = -1
         .ReTippedPackrunId = -1
         .DespatchOrderLineId = -1

@@ -199,7 +199,7 @@ Partial Public Class Pack
         ' With bUnPal False the packs are returned while keeping their pallet id.
         If bUnPal Then
           If Not oPackId.PalletId = -1 Then
-            If Not plObj.UnPalletisePack(oPackId.PalletId, nPackId, errmsg, False, , , , DorleZaConstants.TransTypeIndex.ExportLabelMissing, True, False) Then
+            If Not plObj.UnPalletisePack(oPackId.PalletId, nPackId, errmsg, False, tran, , , DorleZaConstants.TransTypeIndex.ExportLabelMissing, True, False) Then
               errmsg = "Failed to unpalletise " + errmsg
               Throw New Exception(errmsg)
             End If

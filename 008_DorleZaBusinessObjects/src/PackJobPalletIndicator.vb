@@ -687,10 +687,14 @@ Public Class PackJobPalletIndicator
                         Dim value As Integer = checkedObject
                         ' check here if the record already exists..
                         .ClearFilterParameters()
+                        .PackJobId = intParentId
+                        .PalletIndicatorId = value
                         ' The first failed save stops the loop and returns that result; links
                         ' saved earlier in the loop stay saved.
                         If Not RecordExists(filterArgs) Then
                             AddNew()
+                            PackJobId = intParentId
+                            PalletIndicatorId = value
                             Dim result As IMethodResult = SaveRecord(False)
                             If result.Result <> IMethodResult.MethodResultStatus.Success Then
                                 Return result
@@ -703,7 +707,8 @@ Public Class PackJobPalletIndicator
                         Dim value As Integer = unCheckedObject
                         ' deleted
                         .ClearFilterParameters()
-                        .Id("=") = value
+                        .PackJobId = intParentId
+                        .PalletIndicatorId = value
                         If RecordExists(filterArgs) Then
                             ' This stays True on this instance after the loop, so a later delete
                             ' call on the same object also runs enforced.
@@ -821,10 +826,10 @@ Public Class PackJobPalletIndicator
     ''' ---------------------------------------------------------------------------------
     Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         Dim errors As New List(Of IValidateRecordResult)
-        If PackJobId = 0 Then
+        If PackJobId <= 0 Then
             errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Pack Job must be specified."))
         End If
-        If PalletIndicatorId = 0 Then
+        If PalletIndicatorId <= 0 Then
             errors.Add(New ValidateRecordResult(FieldNames.PalletIndicatorId, "Pallet Indicator must be specified."))
         End If
 
@@ -1731,13 +1736,15 @@ Public Class PackJobPalletIndicator
         Dim fieldList As New List(Of Integer)
         Using dbCommand As DbCommand = Data.CreateCommand(sysArgs.Db, Nothing, FilterArgs, selectSql, whereSql, "", orderSql)
 
-            With Data.ExecuteReader(sysArgs, Nothing, dbCommand)
-                Do While .Read
+            Using reader As IDataReader = Data.ExecuteReader(sysArgs, Nothing, dbCommand)
+                With reader
+                    Do While .Read
 
-                    fieldList.Add(.GetInt32(.GetOrdinal("PalletIndicatorId")))
+                        fieldList.Add(.GetInt32(.GetOrdinal("PalletIndicatorId")))
 
-                Loop
-            End With
+                    Loop
+                End With
+            End Using
 
         End Using
 
@@ -1764,12 +1771,14 @@ Public Class PackJobPalletIndicator
         Dim fieldList As New Dictionary(Of Integer, Integer)
         Using dbCommand As DbCommand = Data.CreateCommand(sysArgs.Db, Nothing, FilterArgs, selectSql, whereSql, "", orderSql)
 
-            With Data.ExecuteReader(sysArgs, Nothing, dbCommand)
-                Do While .Read
-                    fieldList.Add(.GetInt32(.GetOrdinal("PalletIndicatorId")), .GetInt32(.GetOrdinal("PalletIndicatorTypeId")))
+            Using reader As IDataReader = Data.ExecuteReader(sysArgs, Nothing, dbCommand)
+                With reader
+                    Do While .Read
+                        fieldList.Add(.GetInt32(.GetOrdinal("PalletIndicatorId")), .GetInt32(.GetOrdinal("PalletIndicatorTypeId")))
 
-                Loop
-            End With
+                    Loop
+                End With
+            End Using
 
         End Using
 
@@ -1780,12 +1789,15 @@ Public Class PackJobPalletIndicator
     ''' This replaces the whole indicator set for a pack job. Every existing link is first removed
     ''' with EnforceDelete, then one row is inserted per id in list order. Each write runs on its
     ''' own, not inside one shared transaction. A repeated id gives a repeated link, since
-    ''' ValidateRecord checks only for zeros.
+    ''' ValidateRecord checks only that both ids are set.
     ''' </summary>
     Public Shared Function UpdatePackjobPalletIndicators(ByVal sysArgs As ISystemArguments, packjobId As Integer, indicatorIds As List(Of Object)) As IMethodResult
         Dim ppi As New PackJobPalletIndicator(sysArgs)
         ppi.EnforceDelete = True
-        ppi.DeleteRecordsByPackJobId(packjobId, False, True)
+        Dim deleteResult As IMethodResult = ppi.DeleteRecordsByPackJobId(packjobId, False, True)
+        If deleteResult.Result <> IMethodResult.MethodResultStatus.Success Then
+            Return deleteResult
+        End If
 
 
         ' For Each casts each item to Integer; an item that cannot be converted raises
@@ -1796,7 +1808,10 @@ Public Class PackJobPalletIndicator
             ppi.AddNew()
             ppi.PackJobId = packjobId
             ppi.PalletIndicatorId = indicatorId
-            ppi.SaveRecord()
+            Dim saveResult As IMethodResult = ppi.SaveRecord()
+            If saveResult.Result <> IMethodResult.MethodResultStatus.Success Then
+                Return saveResult
+            End If
         Next
 
         Return New MethodResult(IMethodResult.MethodResultStatus.Success)

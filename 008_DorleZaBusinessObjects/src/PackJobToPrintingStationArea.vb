@@ -1107,8 +1107,8 @@ Public Class PackJobToPrintingStationArea
             Case ""
                 sGroupBy = ""
                 sOrderBy = ""
-                sSQL = "SELECT  [dbo].[PackJobToPrintingStationArea].PackJobToPrintingStationAreaId As [ID], [dbo].[PrintingStationArea]. AS [Printing Station Area] FROM [dbo].[PackJobToPrintingStationArea]  LEFT OUTER JOIN [dbo].[PrintingStationArea] ON [dbo].[PackJobToPrintingStationArea].PrintingStationAreaId = [dbo].[PrintingStationArea].PrintingStationAreaId"
-                sOrderBy = " ORDER BY dbo.PrintingStationArea. ASC"
+                sSQL = "SELECT  [dbo].[PackJobToPrintingStationArea].PackJobToPrintingStationAreaId As [ID], [dbo].[PrintingStationArea].PrintingStationAreaName AS [Printing Station Area] FROM [dbo].[PackJobToPrintingStationArea]  LEFT OUTER JOIN [dbo].[PrintingStationArea] ON [dbo].[PackJobToPrintingStationArea].PrintingStationAreaId = [dbo].[PrintingStationArea].PrintingStationAreaId"
+                sOrderBy = " ORDER BY dbo.PrintingStationArea.PrintingStationAreaName ASC"
             Case Else
                 'Call a different sub routine based on the dropdownlist argument
                 Throw New SystemException("filterArgs.OptionalStringArgument not supported.")

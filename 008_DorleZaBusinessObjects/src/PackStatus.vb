@@ -475,6 +475,7 @@ Public Class PackStatus
           For index As Integer = 0 To checkedValues.Length - 1  'This is a list of LOOKUP IDs
             Dim itemId As Integer = CInt(checkedValues(index))
             .ClearFilterParameters()
+            .Id = itemId
             If Not Me.RecordExists(filterArgs) Then
               Me.AddNew()
 

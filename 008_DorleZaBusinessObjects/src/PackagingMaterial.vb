@@ -1200,6 +1200,7 @@ Public Class PackagingMaterial
 
                     With filterArgs
                         .ClearFilterParameters()
+                        .Id("=") = intCheckedValue
                     End With
                     If RecordExists(filterArgs) = False Then
                         AddNew()
@@ -1929,13 +1930,13 @@ Public Class PackagingMaterial
 
         Dim supplierCodesView As New vw_PackagingMaterialSupplierCodes(mSysArgs, Nothing)
         Dim fieldNameMap = supplierCodesView.GetKeyFieldnameMap("ID")
-        ' The supplier CSV column must be filled before the Contains filter below reads it.
+        ' The supplier CSV column must be filled before the supplier filter below reads it.
         Util.AddCsvColumnsToDatatable(CType(lastList, DataTable), fieldNameMap, supplierCodesView.GetFieldnameLookupDictionary(New String() {"Supplier"}), AddressOf supplierCodesView.ListAsDataTable)
 
         If piFilterReplace.Length > 0 Then
-            ' Contains is a substring test. Filtering on code AB keeps a row whose Supplier text
-            ' is "XAB, CD".
-            lastList = CType(lastList, DataTable).AsEnumerable.Where(Function(dr) CStr(dr("Supplier")).Contains(piFilterReplace)).CopyToDataTableElseClone
+            ' Each comma-separated code is compared whole. Filtering on code AB does not keep a
+            ' row whose Supplier text is "XAB, CD".
+            lastList = CType(lastList, DataTable).AsEnumerable.Where(Function(dr) CStr(dr("Supplier")).Split({", "}, StringSplitOptions.None).Contains(piFilterReplace)).CopyToDataTableElseClone
 
         End If
 

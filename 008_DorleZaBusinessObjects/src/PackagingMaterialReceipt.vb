@@ -2182,7 +2182,10 @@ End Property
 
     ' True is the restore direction, the counterpart of the False passed from DeleteRecord. It
     ' runs only after every line in the list has been reactivated.
-    PackagingMaterialReceiptMaterial.UpdateInventoryForDeletion(mSysArgs, receiptMaterialIds, True)
+    Dim mrInventory As IMethodResult = PackagingMaterialReceiptMaterial.UpdateInventoryForDeletion(mSysArgs, receiptMaterialIds, True)
+    If mrInventory.Result <> IMethodResult.MethodResultStatus.Success Then
+      Throw New InvalidOperationException(mrInventory.ErrorMessage)
+    End If
 
   End Sub
 

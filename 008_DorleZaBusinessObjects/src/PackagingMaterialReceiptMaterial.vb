@@ -707,9 +707,13 @@ Public Class PackagingMaterialReceiptMaterial
                     Dim optionId As Integer = CInt(checkedValues(i))
 
                     .ClearFilterParameters()
+                    .PackagingMaterialReceiptId = id
+                    .PackagingMaterialId = optionId
 
                     If RecordExists(filterArgs) = False Then
                         Me.AddNew()
+                        Me.PackagingMaterialReceiptId = id
+                        Me.PackagingMaterialId = optionId
                         methodResult = Me.SaveRecord(False)
                         ' A failed save or delete returns at once, and changes already made
                         ' for earlier values remain.
@@ -721,7 +725,8 @@ Public Class PackagingMaterialReceiptMaterial
                     Dim optionId As Integer = CInt(unCheckedValues(i))
 
                     .ClearFilterParameters()
-                    .Id = optionId
+                    .PackagingMaterialReceiptId = id
+                    .PackagingMaterialId = optionId
 
                     If RecordExists(filterArgs) Then
                         Me.EnforceDelete = True
@@ -855,7 +860,7 @@ Public Class PackagingMaterialReceiptMaterial
             errors.Add(New Torvovia.Core.ValidateRecordResult(DISPLAY_FIELDNAME, "Packaging Material Receipt must be specified."))
         End If
 
-        If PackagingMaterialId = 0 Then
+        If PackagingMaterialId <= 0 Then
             errors.Add(New Torvovia.Core.ValidateRecordResult(FieldNames.PackagingMaterialId, "Packaging Material must be specified."))
         End If
 
@@ -997,7 +1002,7 @@ Public Class PackagingMaterialReceiptMaterial
             Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
-            ' A SqlException with this error code is returned with the message from
+            ' A SqlException with this error number is returned with the message from
             ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the generic
             ' message below.
             If (TypeOf ex Is Data.SqlClient.SqlException) Then

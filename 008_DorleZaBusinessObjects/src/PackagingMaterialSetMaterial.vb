@@ -703,8 +703,12 @@ Public Class PackagingMaterialSetMaterial
           For i As Integer = 0 To checkedValues.Length - 1
             value = checkedValues(i)
             .ClearFilterParameters()
+            .PackagingMaterialSetId("=") = CInt(parentId)
+            .PackagingMaterialId("=") = value
             If Not RecordExists(filterArgs) Then
               AddNew()
+              PackagingMaterialSetId = CInt(parentId)
+              PackagingMaterialId = value
               Dim methRes As IMethodResult = SaveRecord(False)
               If methRes.Result <> MethodResultStatus.Success Then Return methRes
             End If
@@ -715,7 +719,8 @@ Public Class PackagingMaterialSetMaterial
           For i As Integer = 0 To unCheckedValues.Length - 1
             value = unCheckedValues(i)
             .ClearFilterParameters()
-            .Id("=") = value
+            .PackagingMaterialSetId("=") = CInt(parentId)
+            .PackagingMaterialId("=") = value
             If RecordExists(filterArgs) Then
               ' EnforceDelete stays True on this object after the method returns.
               Me.EnforceDelete = True

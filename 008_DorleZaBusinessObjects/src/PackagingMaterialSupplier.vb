@@ -510,6 +510,7 @@ Public Class PackagingMaterialSupplier
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim idPrimary As Integer = CType(checkedValues(i), Integer)
                         .ClearFilterParameters()
+                        .Id() = idPrimary
                         If Not RecordExists(myFilterArguments) Then
                             Me.AddNew()
 

@@ -594,8 +594,12 @@ Public Class PackagingMaterialToPackagingTag
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim recId As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .PackagingMaterialId("=") = parentKeyId
+                        .IdentifyingTagId("=") = recId
                         If Not RecordExists(childArgs) Then
                             AddNew()
+                            PackagingMaterialId = parentKeyId
+                            IdentifyingTagId = recId
                             res = SaveRecord(False)
                             If res.Result <> IMethodResult.MethodResultStatus.Success Then Return res
                         End If

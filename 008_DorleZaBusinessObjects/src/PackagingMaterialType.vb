@@ -423,6 +423,7 @@ Public Class PackagingMaterialType : Inherits Torvovia.Core.BaseBusinessClass
             For iCx As Integer = 0 To checkedValues.Length - 1
                 Dim packagingMaterialTypeId As Integer = CInt(checkedValues(iCx))
                 .ClearFilterParameters()
+                .Id("=") = packagingMaterialTypeId
                 If RecordExists(args) = False Then
                     ' record does not exist add
                     AddNew()

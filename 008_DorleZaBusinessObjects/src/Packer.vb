@@ -612,7 +612,7 @@ Public Class Packer
                     Return New MethodResult(IMethodResult.MethodResultStatus.ResultOk)
                 End If
                 Try
-                    Dim myCmd As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
+                    Using myCmd As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
                     ' The UPDATE matches only when both the id and the loaded timestamp still
                     ' match. Zero rows means another save changed the record after it was
                     ' loaded, so the caller is told to reopen it.
@@ -638,6 +638,7 @@ Public Class Packer
                         mbIsNew = False
                         mRes.Result = IMethodResult.MethodResultStatus.ResultOk
                     End If
+                    End Using
                 Catch ex As Exception
                     ' Failures are returned, not thrown, and mbIsNew keeps its value. A retry
                     ' on a new record therefore inserts again.

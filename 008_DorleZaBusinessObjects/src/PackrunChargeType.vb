@@ -1126,6 +1126,7 @@ Public Class PackrunChargeType
 
                         'Check that record does not exist before adding.
                         .ClearFilterParameters()
+                        .Id = id
 
                         If RecordExists(filter) = False Then
                             AddNew()

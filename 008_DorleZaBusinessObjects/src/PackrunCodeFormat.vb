@@ -426,6 +426,7 @@ Imports DorleZa.DapperObjects
                     For i As Integer = 0 To checkedValues.Length - 1
                         myId = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = myId
                         If Not RecordExists(filterArgs) Then
                             AddNew()
                             Dim result As IMethodResult

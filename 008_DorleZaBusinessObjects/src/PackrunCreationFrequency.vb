@@ -435,6 +435,7 @@ Public Class PackrunCreationFrequency
                     For ctr = 0 To checkedValues.Length - 1
                         Dim checkedId As Integer = CType(checkedValues(ctr), Integer)
                         .ClearFilterParameters()
+                        .Id("=") = checkedId
                         If Not RecordExists(filterArgs) Then
                             Me.AddNew()
                             savResult = Me.SaveRecord(False)

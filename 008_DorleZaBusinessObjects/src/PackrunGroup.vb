@@ -439,6 +439,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
           For i As Integer = 0 To checkedValues.Length - 1
             Dim value As Integer = checkedValues(i)
             .ClearFilterParameters()
+            .Id() = value
             If RecordExists(args) Then
               'its already there, do nothing.
             Else

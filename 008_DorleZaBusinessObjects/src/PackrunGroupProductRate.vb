@@ -670,8 +670,9 @@ Public Class PackrunGroupProductRate
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         Dim errors As New List(Of IValidateRecordResult)
 
-        ' Nothing compares as 0 for an Integer, so only 0 fails this check.
-        If PackrunGroupId = Nothing Then
+        ' Nothing compares as 0 for an Integer, and -1 is the unset column default, so both
+        ' fail this check.
+        If PackrunGroupId = Nothing OrElse PackrunGroupId = -1 Then
             errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Packrun Group must be specified."))
         End If
 
@@ -679,7 +680,7 @@ Public Class PackrunGroupProductRate
             errors.Add(New ValidateRecordResult("PaymentRunID", "Payment Run must be specified."))
         End If
 
-        If ProductId = Nothing Then
+        If ProductId = Nothing OrElse ProductId = -1 Then
             errors.Add(New ValidateRecordResult("ProductID", "Product must be specified."))
         End If
 

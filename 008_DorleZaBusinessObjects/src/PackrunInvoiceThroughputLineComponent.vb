@@ -450,7 +450,8 @@ Imports System.ComponentModel.DataAnnotations
                     For intIndex As Integer = 0 To unCheckedValues.Length - 1
                         intUnCheckedValue = CInt(unCheckedValues(intIndex))
                         .ClearFilterParameters()
-                        .Id = intUnCheckedValue
+                        .PackrunInvoiceThroughputLineId() = intParentId
+                        .ThroughputComponentId() = intUnCheckedValue
 
                         If RecordExists(myFilterArgs) Then
                             EnforceDelete = True
@@ -850,11 +851,11 @@ Imports System.ComponentModel.DataAnnotations
                 strJoinTable = ""
                 strJoinCommand1 = ""
                 strTableAndFieldName = "SELECT  [dbo].[PackrunInvoiceThroughputLineComponent].PackrunInvoiceThroughputLineComponentId As [ID], " +
-                                "[dbo].[PackrunInvoiceThroughputLine]. AS [Packrun Invoice Throughput Line] " +
+                                "[dbo].[PackrunInvoiceThroughputLine].PackrunInvoiceThroughputLineId AS [Packrun Invoice Throughput Line] " +
                                 "FROM [dbo].[PackrunInvoiceThroughputLineComponent] " +
                                 " LEFT OUTER JOIN [dbo].[PackrunInvoiceThroughputLine]" + _
                                 " ON [dbo].[PackrunInvoiceThroughputLineComponent].PackrunInvoiceThroughputLineId = [dbo].[PackrunInvoiceThroughputLine].PackrunInvoiceThroughputLineId"
-                strJoinCommand1 = " ORDER BY dbo.PackrunInvoiceThroughputLine. ASC"
+                strJoinCommand1 = " ORDER BY dbo.PackrunInvoiceThroughputLine.PackrunInvoiceThroughputLineId ASC"
             Case Else
                 Throw New SystemException("filterArgs.OptionalStringArgument not supported.")
         End Select

@@ -824,8 +824,12 @@ Public Class PackrunLabourUnit
                     For I = 0 To checkedValues.Length - 1
                         intSelectedLabourRoleId = CType(checkedValues.GetValue(I), Integer)
                         .ClearFilterParameters()
+                        .LabourRoleId("=") = intSelectedLabourRoleId
+                        .PackrunId("=") = intPackrunId
                         If Not RecordExists(args) Then
                             AddNew()
+                            LabourRoleId = intSelectedLabourRoleId
+                            PackrunId = intPackrunId
                             Dim methodResult As IMethodResult = SaveRecord(False)
                             If methodResult.Result <> IMethodResult.MethodResultStatus.Success Then
                                 Return methodResult

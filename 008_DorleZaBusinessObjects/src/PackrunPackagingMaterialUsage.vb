@@ -514,8 +514,12 @@ Public Class PackrunPackagingMaterialUsage
           For i As Integer = 0 To checkedValues.Length - 1
             Dim checkedKey As Integer = CInt(checkedValues(i))
             .ClearFilterParameters()
+            .PackrunId("=") = parentKey
+            .PackagingMaterialId("=") = checkedKey
             If Not RecordExists(CType(args, IFilterArguments)) Then
               AddNew()
+              PackrunId = parentKey
+              PackagingMaterialId = checkedKey
               Dim saveResult As IMethodResult = SaveRecord(False)
               If saveResult.Result <> IMethodResult.MethodResultStatus.Success Then
                 Return saveResult
@@ -525,7 +529,8 @@ Public Class PackrunPackagingMaterialUsage
           For i As Integer = 0 To unCheckedValues.Length - 1
             Dim unCheckedKey As Integer = CInt(unCheckedValues(i))
             .ClearFilterParameters()
-            .Id("=") = unCheckedKey
+            .PackrunId("=") = parentKey
+            .PackagingMaterialId("=") = unCheckedKey
             If RecordExists(CType(args, IFilterArguments)) Then
               EnforceDelete = True
               Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)

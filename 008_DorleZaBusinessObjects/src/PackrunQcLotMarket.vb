@@ -510,8 +510,12 @@ Public Class PackrunQcLotMarket
                 Dim FamilyID As Integer = CInt(checkedValues(x))
 
                 .ClearFilterParameters()
+                .PackrunQcLotId("=") = PId
+                .MarketId("=") = FamilyID
                 If Not RecordExists(fa) Then
                     AddNew()
+                    PackrunQcLotId = PId
+                    MarketId = FamilyID
 
                     Dim result As Torvovia.Interfaces.IMethodResult = SaveRecord(False)
                     If result.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
@@ -523,7 +527,8 @@ Public Class PackrunQcLotMarket
             For x As Integer = 0 To unCheckedValues.Length - 1
                 Dim FamilyID As Integer = CInt(unCheckedValues(x))
                 .ClearFilterParameters()
-                .Id("=") = FamilyID
+                .PackrunQcLotId("=") = PId
+                .MarketId("=") = FamilyID
                 If RecordExists(fa) Then
                     EnforceDelete = True
                     Dim result As Torvovia.Interfaces.IMethodResult = DeleteRecordsByFilterArguments(fa, False, True)

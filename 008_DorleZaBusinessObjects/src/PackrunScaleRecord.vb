@@ -491,6 +491,7 @@ Public Class PackrunScaleRecord
                     For i As Integer = 0 To checkedValues.Length - 1
                         iId = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = iId
 
                         If RecordExists(sos) Then
                             'nothing to do as record already exists
@@ -611,7 +612,7 @@ Public Class PackrunScaleRecord
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         Dim errors As New List(Of IValidateRecordResult)
 
-        If Me.PackrunId = 0  Then 
+        If Me.PackrunId <= 0 Then
             errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Packrun must be specified."))
         End If
         If Me.PackrunScaleRecordTime = Constants.EmptyDateValue Then

@@ -429,6 +429,7 @@ Public Overrides Property ConcurTimeStamp() As Byte()
                     For n As Integer = 0 To checkedValues.Length - 1
                         Dim checkedId As Integer = CType(checkedValues(n), Integer)
                         .ClearFilterParameters()
+                        .Id = checkedId
 
                         If Not RecordExists(f) Then
                             Me.AddNew()
@@ -655,7 +656,7 @@ Public Overrides Property ConcurTimeStamp() As Byte()
                 Catch ex As Exception
 
                     If TypeOf ex Is System.Data.SqlClient.SqlException Then
-                        ' Only a SqlException with this error code gets the foreign-key message
+                        ' Only a SqlException with this error number gets the foreign-key message
                         ' built by CoreApplication. Every other exception gets the general
                         ' message.
                         Const FOREIGN_KEY_CONSTRAINT As Integer = 547

@@ -586,9 +586,13 @@ Imports System.ComponentModel.DataAnnotations
                     For i = 0 To checkedValues.Length - 1
                         Dim fieldID As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .PackrunId = parentIDValue
+                        .ProductId = fieldID
                         If RecordExists(filterArgs) = False Then
                             'uncheck record does not exist, so need to add it.
                             AddNew()
+                            PackrunId = parentIDValue
+                            ProductId = fieldID
                             Dim result As IMethodResult = SaveRecord(False)
                             ' Processing stops at the first non-Success result. The remaining
                             ' checked and unchecked values are not processed.
@@ -598,7 +602,8 @@ Imports System.ComponentModel.DataAnnotations
                     For i = 0 To unCheckedValues.Length - 1
                         Dim fieldID As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
-                        .Id = fieldID
+                        .PackrunId = parentIDValue
+                        .ProductId = fieldID
                         If RecordExists(filterArgs) Then
                             'unchecked record still exists, so needs to be deleted.
                             EnforceDelete = True
@@ -729,12 +734,12 @@ Imports System.ComponentModel.DataAnnotations
     ''' Will halt the code if there is an error.
     ''' </remarks>
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
-        ' Only exactly zero counts as missing for the two keys and Rate. Any other value,
-        ' including a negative rate, passes.
+        ' Zero or a negative value counts as missing for the two keys, and exactly zero for Rate.
+        ' Any other rate, including a negative one, passes.
         Dim ValidateErrors As New List(Of IValidateRecordResult)()
-        If PackrunId = 0 Then _
+        If PackrunId <= 0 Then _
             ValidateErrors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Packrun must be specified."))
-        If ProductId = 0 Then _
+        If ProductId <= 0 Then _
             ValidateErrors.Add(New ValidateRecordResult(FieldNames.ProductId, "Product must be specified."))
         If Rate = 0D Then _
             ValidateErrors.Add(New ValidateRecordResult(FieldNames.Rate, "Rate must be specified."))

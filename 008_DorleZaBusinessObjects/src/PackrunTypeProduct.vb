@@ -554,8 +554,12 @@ Public Class PackrunTypeProduct
             For i As Integer = 0 To checkedValues.Length - 1
                 Dim checkedValue As Integer = CInt(checkedValues(i))
                 .ClearFilterParameters()
+                .PackrunTypeId = parentIdValue
+                .ProductTypeId = checkedValue
                 If Not RecordExists(filterArgs) Then
                     AddNew()
+                    PackrunTypeId = parentIdValue
+                    ProductTypeId = checkedValue
                     Dim saveResult As IMethodResult = SaveRecord(False)
                     If saveResult.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return saveResult
@@ -565,7 +569,8 @@ Public Class PackrunTypeProduct
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim unCheckedValue As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
-                .Id = unCheckedValue
+                .PackrunTypeId = parentIdValue
+                .ProductTypeId = unCheckedValue
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

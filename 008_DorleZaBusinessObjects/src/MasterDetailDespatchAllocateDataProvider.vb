@@ -224,7 +224,7 @@ Public Class MasterDetailDespatchAllocateDataProvider
             If kgPack.Count > 0 Then
                 Dim newDataRow As DataRow = dtCopy.LoadDataRow(kgPack.First.ItemArray, True)
                 ' Kilogram rows weighing 12.5 and 7.5 give one row with a pack quantity of 20.
-                newDataRow(PackQuantityFieldName) = g.Sum(Function(dr) CDec(dr("Weight")))
+                newDataRow(PackQuantityFieldName) = kgPack.Sum(Function(dr) CDec(dr("Weight")))
             End If
             Dim unitPack = g.Where(Function(dr) dr("OrderUnitTypeID") <> OrderUnitType.OrderUnitTypeIndex.Kg)
             If unitPack.Count > 0 Then

@@ -233,9 +233,8 @@ Public Class MasterDetailDespatchDataProvider
 
             If fruitWeighingGroup.Count > 0 Then
                 Dim nw = masterTable.LoadDataRow(fruitWeighingGroup.First.ItemArray, True)
-                ' This sums Weight over every row in the group, not only the Kg rows, and
-                ' stores it on a single row.
-                nw(PackQuantityFieldName) = gr.Sum(Function(dr As DataRow) CDec(dr("Weight")))
+                ' This sums Weight over the group's Kg rows and stores it on a single row.
+                nw(PackQuantityFieldName) = fruitWeighingGroup.Sum(Function(dr As DataRow) CDec(dr("Weight")))
             End If
 
             Dim countWeighingGroup = gr.Where(Function(dr As DataRow) dr("OrderUnitTypeID") <> OrderUnitType.OrderUnitTypeIndex.Kg)
@@ -250,9 +249,8 @@ Public Class MasterDetailDespatchDataProvider
 
             Else
                 If countWeighingGroup.Count > 0 Then
-                    ' Every row of the group is appended again with quantity 1, including any
-                    ' Kg row already rolled up above.
-                    For Each frit In gr
+                    ' Each non-Kg row of the group is appended with quantity 1.
+                    For Each frit In countWeighingGroup
                         masterTable.LoadDataRow(frit.ItemArray, True)(PackQuantityFieldName) = 1
                     Next
 

@@ -1099,8 +1099,8 @@ Public Class PaymentAccountPaymentLine
                 Dim sGroupBy, sOrderBySql As String
                 sGroupBy = ""
                 sOrderBySql = ""
-                sSelect = "SELECT  [dbo].[PaymentAccountPaymentLine].PaymentAccountPaymentLineId As [ID], [dbo].[PaymentAccountPayment]. AS [Payment Account Payment] FROM [dbo].[PaymentAccountPaymentLine]  LEFT OUTER JOIN [dbo].[PaymentAccountPayment] ON [dbo].[PaymentAccountPaymentLine].PaymentAccountPaymentId = [dbo].[PaymentAccountPayment].PaymentAccountPaymentId"
-                sOrderBy = " ORDER BY dbo.PaymentAccountPayment. ASC"
+                sSelect = "SELECT  [dbo].[PaymentAccountPaymentLine].PaymentAccountPaymentLineId As [ID], [dbo].[PaymentAccountPayment].PaymentAccountPaymentId AS [Payment Account Payment] FROM [dbo].[PaymentAccountPaymentLine]  LEFT OUTER JOIN [dbo].[PaymentAccountPayment] ON [dbo].[PaymentAccountPaymentLine].PaymentAccountPaymentId = [dbo].[PaymentAccountPayment].PaymentAccountPaymentId"
+                sOrderBy = " ORDER BY dbo.PaymentAccountPayment.PaymentAccountPaymentId ASC"
             Case Else
                 Throw New System.NotImplementedException("filterArgs.OptionalStringArgument not supported.")
         End Select

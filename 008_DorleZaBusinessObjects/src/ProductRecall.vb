@@ -1198,11 +1198,11 @@ Public Class ProductRecall
 
                 sSql_GroupBy = ""
                 sSqlOrderBy = ""
-                sSqlSelect = "SELECT  [dbo].[ProductRecall].ProductRecallId As [ID], [dbo].[ProductIssueLine]. AS [Product Issue Line] " _
+                sSqlSelect = "SELECT  [dbo].[ProductRecall].ProductRecallId As [ID], [dbo].[ProductIssueLine].ProductIssueLineId AS [Product Issue Line] " _
                     & "FROM [dbo].[ProductRecall] " _
                     & " LEFT OUTER JOIN [dbo].[ProductIssueLine] ON [dbo].[ProductRecall].ProductIssueLineId = [dbo].[ProductIssueLine].ProductIssueLineId"
 
-                sSqlOrderBy = " ORDER BY dbo.ProductIssueLine. ASC"
+                sSqlOrderBy = " ORDER BY dbo.ProductIssueLine.ProductIssueLineId ASC"
 
             Case Else
                 Throw New SystemException("filterArgs.OptionalStringArgument not supported.")

@@ -1238,9 +1238,9 @@ Public Class ProductToPalletTypeFacilityToMaterialSet
         Select Case filterArgs.OptionalStringArgument
             Case ""
                 sGroupBy = ""
-                sSQL = "SELECT  " & TABLE_NAME & ".ProductToPalletTypeFacilityToMaterialSetId As [ID], [dbo].[ProductToPalletType]. AS [Product To Pallet Type] FROM " & TABLE_NAME & " " &
+                sSQL = "SELECT  " & TABLE_NAME & ".ProductToPalletTypeFacilityToMaterialSetId As [ID], [dbo].[ProductToPalletType].ProductToPalletTypeId AS [Product To Pallet Type] FROM " & TABLE_NAME & " " &
                       " LEFT OUTER JOIN [dbo].[ProductToPalletType] ON " & TABLE_NAME & ".ProductToPalletTypeId = [dbo].[ProductToPalletType].ProductToPalletTypeId"
-                sSQLOrderBy = " ORDER BY dbo.ProductToPalletType. ASC"
+                sSQLOrderBy = " ORDER BY dbo.ProductToPalletType.ProductToPalletTypeId ASC"
             Case Else
                 Throw New System.SystemException("filterArgs.OptionalStringArgument not supported.")
         End Select

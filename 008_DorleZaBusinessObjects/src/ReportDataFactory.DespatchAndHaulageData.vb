@@ -521,7 +521,9 @@ Partial Public Class ReportDataFactory
                 Next
             End If
 
-            additionalWhere = String.Format(" vw_PackagingTransactionReport.PackagingMaterialInventoryId in (SELECT PackagingMaterialInventory.PackagingMaterialInventoryId FROM PackagingMaterialInventory INNER JOIN PackagingMaterial ON PackagingMaterialInventory.PackagingMaterialId = PackagingMaterial.PackagingMaterialId INNER JOIN PackagingMaterialToPackagingTag ON PackagingMaterial.PackagingMaterialId = PackagingMaterialToPackagingTag.PackagingMaterialId INNER JOIN IdentifyingTag ON PackagingMaterialToPackagingTag.IdentifyingTagId = IdentifyingTag.IdentifyingTagId Where IdentifyingTag.IdentifyingTagId in ({0}))", tagIds)
+            If tagIds <> "" Then
+                additionalWhere = String.Format(" vw_PackagingTransactionReport.PackagingMaterialInventoryId in (SELECT PackagingMaterialInventory.PackagingMaterialInventoryId FROM PackagingMaterialInventory INNER JOIN PackagingMaterial ON PackagingMaterialInventory.PackagingMaterialId = PackagingMaterial.PackagingMaterialId INNER JOIN PackagingMaterialToPackagingTag ON PackagingMaterial.PackagingMaterialId = PackagingMaterialToPackagingTag.PackagingMaterialId INNER JOIN IdentifyingTag ON PackagingMaterialToPackagingTag.IdentifyingTagId = IdentifyingTag.IdentifyingTagId Where IdentifyingTag.IdentifyingTagId in ({0}))", tagIds)
+            End If
 
         End If
 

@@ -1039,9 +1039,9 @@ Partial Public Class SecurityGroupFunctionalityObject
             mySQLJoins = ""
             mySQLOrderBy = ""
 
-            mySQL = "SELECT  [dbo].[SecurityGroupFunctionalityObject].SecurityGroupFunctionalityObjectId As [ID], [dbo].[SecurityGroupFunctionality]. AS [Security Group Functionality] FROM [dbo].[SecurityGroupFunctionalityObject] " & " LEFT OUTER JOIN [dbo].[SecurityGroupFunctionality] ON [dbo].[SecurityGroupFunctionalityObject].SecurityGroupFunctionalityId = [dbo].[SecurityGroupFunctionality].SecurityGroupFunctionalityId"
+            mySQL = "SELECT  [dbo].[SecurityGroupFunctionalityObject].SecurityGroupFunctionalityObjectId As [ID], [dbo].[SecurityGroupFunctionality].SecurityGroupFunctionalityId AS [Security Group Functionality] FROM [dbo].[SecurityGroupFunctionalityObject] " & " LEFT OUTER JOIN [dbo].[SecurityGroupFunctionality] ON [dbo].[SecurityGroupFunctionalityObject].SecurityGroupFunctionalityId = [dbo].[SecurityGroupFunctionality].SecurityGroupFunctionalityId"
 
-            mySQLOrderBy = " ORDER BY dbo.SecurityGroupFunctionality. ASC"
+            mySQLOrderBy = " ORDER BY dbo.SecurityGroupFunctionality.SecurityGroupFunctionalityId ASC"
 
         Else
             Throw New SystemException("filterArgs.OptionalStringArgument not supported.")

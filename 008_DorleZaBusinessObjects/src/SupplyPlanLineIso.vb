@@ -923,11 +923,11 @@ Imports Torvovia.Interfaces
                 orderBySql = ""
                 Dim selectSql As String = ""
                 sql = "SELECT  [dbo].[SupplyPlanLineISO].SupplyPlanLineISOId As [ID], " &
-                    "[dbo].[SupplyPlanLine]. AS [Supply Plan Line] " &
+                    "[dbo].[SupplyPlanLine].SupplyPlanLineId AS [Supply Plan Line] " &
                     "FROM [dbo].[SupplyPlanLineISO]  " &
                         "LEFT OUTER JOIN [dbo].[SupplyPlanLine] ON " &
                             "[dbo].[SupplyPlanLineISO].SupplyPlanLineId = [dbo].[SupplyPlanLine].SupplyPlanLineId"
-                listOrderBySort = " ORDER BY dbo.SupplyPlanLine. ASC"
+                listOrderBySort = " ORDER BY dbo.SupplyPlanLine.SupplyPlanLineId ASC"
             Case Else
                 Throw New SystemException("filterArgs.OptionalStringArgument not supported.")
         End Select

@@ -879,9 +879,9 @@ Imports System.Runtime.Serialization
                 sColumnsGroupBy = ""
                 sColumnsOrderBy = ""
                 sColumns = "" _
-                    & "SELECT  [dbo].[TemplatePackJobToPrintingStationArea].TemplatePackJobToPrintingStationAreaId As [ID], [dbo].[TemplatePackJob]. AS [Template Pack Job] " _
+                    & "SELECT  [dbo].[TemplatePackJobToPrintingStationArea].TemplatePackJobToPrintingStationAreaId As [ID], [dbo].[TemplatePackJob].TemplatePackJobId AS [Template Pack Job] " _
                     & "FROM [dbo].[TemplatePackJobToPrintingStationArea]  LEFT OUTER JOIN [dbo].[TemplatePackJob] ON [dbo].[TemplatePackJobToPrintingStationArea].TemplatePackJobId = [dbo].[TemplatePackJob].TemplatePackJobId"
-                sColumnsOrderBy = " ORDER BY dbo.TemplatePackJob. ASC"
+                sColumnsOrderBy = " ORDER BY dbo.TemplatePackJob.TemplatePackJobId ASC"
 
             Case Else : Throw New SystemException("filterArgs.OptionalStringArgument not supported.")
         End Select

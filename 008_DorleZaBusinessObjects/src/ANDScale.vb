@@ -39,10 +39,9 @@ Public Class ANDScale
             ' Drops the "+" and the "kg": "+00001.2kg" gives "00001.2", read as 1.2.
             input = input.Substring(1, input.Length - 3)
 
-            If (IsNumeric(input) = False) Then Throw New Exception
-
             Dim output As Double
-            output = CDbl(input)
+            If (Double.TryParse(input, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, output) = False) Then Throw New Exception
+
             Return New IHardwarePeripheralInputHandler.InputResult With {.Weight = output, .Valid = True}
 
         Catch ex As Exception

@@ -1900,7 +1900,8 @@ INNER JOIN dbo.[Vendor] ON [dbo].[CreditNoteOperationalCost].[VendorId] = dbo.[V
 
     Public Function GetBusinessObject(objectId As Integer) As Torvovia.Core.BaseBusinessClass Implements Interfaces.ICharacteristicParent.GetBusinessObject
         Dim BusinessObject As New CreditNoteOperationalCost(mSysArgs, mDbTransaction)
-        BusinessObject.OpenRecord(objectId)
+        Dim result As Torvovia.Interfaces.IMethodResult = BusinessObject.OpenRecord(objectId)
+        If result.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException("Unable to open " & BusinessObject.ClassNameAsWords & " record. " & result.ErrorMessage)
         Return BusinessObject
     End Function
 

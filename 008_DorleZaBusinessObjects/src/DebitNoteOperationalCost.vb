@@ -1907,12 +1907,13 @@ INNER JOIN dbo.[Vendor] ON [dbo].[DebitNoteOperationalCost].[VendorId] = dbo.[Ve
 #End Region
 
     ''' <summary>
-    ''' The OpenRecord result is ignored, so the instance is returned whether or not the record was
-    ''' found.
+    ''' If OpenRecord fails, an ApplicationException is thrown, so the instance is returned only
+    ''' when the record was found.
     ''' </summary>
     Public Function GetBusinessObject(objectId As Integer) As Torvovia.Core.BaseBusinessClass Implements ICharacteristicParent.GetBusinessObject
         Dim returnValue = New DebitNoteOperationalCost(mSysArgs, mDbTransaction)
-        returnValue.OpenRecord(objectId)
+        Dim result As IMethodResult = returnValue.OpenRecord(objectId)
+        If result.Result <> IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException("Unable to open " & returnValue.ClassNameAsWords & " record. " & result.ErrorMessage)
         Return returnValue
     End Function
 

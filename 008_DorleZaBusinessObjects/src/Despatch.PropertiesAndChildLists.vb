@@ -499,7 +499,7 @@ Partial Public Class Despatch
     Public ReadOnly Property DespatchAllocatePallets() As List(Of DespatchAllocatePallet)
         Get
             Dim despatchAllocatePallet As New DespatchAllocatePallet(mSysArgs, mDbTransaction)
-            Return despatchAllocatePallet.ListAsDespatchAllocatePalletsByDespatchId(CInt(ID), CreatedDateTime)
+            Return despatchAllocatePallet.ListAsDespatchAllocatePalletsByDespatchId(CInt(ID), mSysArgs.GetServerDate)
         End Get
     End Property
     Public ReadOnly Property DespatchAllocatePartPallets() As List(Of DespatchAllocatePartPallet)

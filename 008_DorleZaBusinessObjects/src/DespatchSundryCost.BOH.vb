@@ -68,7 +68,8 @@ WHERE DespatchSundryCostId = @DespatchSundryCostId"
 
     Public Function GetBusinessObject(ByVal objectId As Integer) As BaseBusinessClass Implements ICharacteristicParent.GetBusinessObject
         Dim costLine As New DespatchSundryCost(mSysArgs, mDbTransaction)
-        costLine.OpenRecord(objectId)
+        Dim result As IMethodResult = costLine.OpenRecord(objectId)
+        If result.Result <> IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException("Unable to open " & costLine.ClassNameAsWords & " record. " & result.ErrorMessage)
         Return costLine
     End Function
 

@@ -25,11 +25,10 @@ Public Class ElvalinScale
             ' throw and give an invalid result.
             input = input.Substring(4)
 
-            If Not IsNumeric(input) Then
+            Dim weight As Double
+            If Not Double.TryParse(input, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, weight) Then
                 Throw New Exception
             End If
-
-            Dim weight As Double = input
 
             returnValue = New IHardwarePeripheralInputHandler.InputResult With {.Weight = weight, .Valid = True}
         Catch ex As Exception

@@ -26,9 +26,10 @@ Public Class ElvalinScale
             value = value.Substring(0, value.Length - 2)
 
             ' The value should now be numeric - if not throw an exception
-            If Not IsNumeric(value) Then Throw New Exception
+            Dim weight As Double
+            If Not Double.TryParse(value, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, weight) Then Throw New Exception
             Return New IHardwarePeripheralInputHandler.InputResult With {
-                .Weight = CType(value, Double),
+                .Weight = weight,
                 .Valid = True
             }
         Catch ex As Exception

@@ -52,10 +52,10 @@ Public Class EvrenexScale
         value = splitted(2)
         value = value.Replace("+", String.Empty)
         value = value.Replace("kg", String.Empty)
-        If IsNumeric(value) = False Then
+        Dim Weight As Double
+        If Double.TryParse(value, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, Weight) = False Then
           Return Result
         End If
-        Dim Weight As Double = CDbl(value)
         Result.Weight = Weight
         ' Valid is set only after the field parses as a number.
         Result.Valid = True

@@ -103,7 +103,7 @@ Public Class IxvinixScale
             Dim firstblankFound As Integer = value.LastIndexOf(" ") + 1
 
             ' Reads from just after the last space, or from the start if there is none, up to the
-            ' first N or M. ETX has to follow that N or M, otherwise it is taken in and IsNumeric
+            ' first N or M. ETX has to follow that N or M, otherwise it is taken in and the parse
             ' fails. For example "  12.5N" followed by ETX gives 12.5.
             For i As Integer = firstblankFound To value.Length - 1
                 If carray(i) = "N" OrElse carray(i) = "M" Then Exit For
@@ -112,10 +112,9 @@ Public Class IxvinixScale
 
             Dim lcValue As String = String.Join("", lcList)
 
-            If Not IsNumeric(lcValue) Then Throw New Exception
-
             Dim weight As Double
-            weight = CDbl(lcValue)
+            If Not Double.TryParse(lcValue, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, weight) Then Throw New Exception
+
             DataBuffer = String.Empty
 
             ' RawInput holds the full joined frame, not just the last fragment.
@@ -232,9 +231,8 @@ Public Class EvvazoScale
             Next
 
             Dim weight As Double
-            If Not IsNumeric(value) Then Throw New Exception
+            If Not Double.TryParse(value, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, weight) Then Throw New Exception
 
-            weight = CDbl(value)
             DataBuffer = String.Empty
 
             Return New IHardwarePeripheralInputHandler.InputResult With {.Weight = weight, .Valid = True}

@@ -1692,7 +1692,8 @@ Public Class MasterPurchaseOrderOperationalCost : Inherits BaseBusinessClass
 
     Public Function GetBusinessObject(objectId As Integer) As BaseBusinessClass Implements ICharacteristicParent.GetBusinessObject
         Dim businessObject As New MasterPurchaseOrderOperationalCost(mSysArgs, mDbTransaction)
-        businessObject.OpenRecord(objectId)
+        Dim result As IMethodResult = businessObject.OpenRecord(objectId)
+        If result.Result <> IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException("Unable to open " & businessObject.ClassNameAsWords & " record. " & result.ErrorMessage)
         Return businessObject
     End Function
 

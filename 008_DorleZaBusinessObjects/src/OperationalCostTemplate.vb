@@ -1357,7 +1357,8 @@ WHERE (OperationalCostTemplateId = @TemplateId)"
 
     Public Function GetBusinessObject(objectId As Integer) As BaseBusinessClass Implements ICharacteristicParent.GetBusinessObject
         Dim value As New OperationalCostTemplate(mSysArgs, mDbTransaction)
-        value.OpenRecord(objectId)
+        Dim result As IMethodResult = value.OpenRecord(objectId)
+        If result.Result <> IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException("Unable to open " & value.ClassNameAsWords & " record. " & result.ErrorMessage)
         Return value
     End Function
 

@@ -476,7 +476,7 @@ Partial Public Class Pack
         ' PalletId -1 means the pack is on no pallet, so there is nothing to unpalletise.
         If Not p.PalletId = -1 Then
           Dim LSK As New Pallet(mSysArgs)
-          If Not LSK.UnPalletisePack(p.PalletId, p.ID, errmsg, False, Nothing, "", False, DorleZaConstants.TransTypeIndex.Repack_Pallet, True, False) Then
+          If Not LSK.UnPalletisePack(p.PalletId, p.ID, errmsg, False, myTransaction, "", False, DorleZaConstants.TransTypeIndex.Repack_Pallet, True, False) Then
             errmsg = "Failed to unpalletise " & errmsg
             Throw New Exception(errmsg)
           End If
@@ -600,7 +600,7 @@ Partial Public Class Pack
         If Not p.PalletId = -1 Then
           ' Unpalletising for a write-off is recorded as Write_Off_Unpalletise rather than
           ' Repack_Pallet.
-          If Not l.UnPalletisePack(p.PalletId, PackId, errmsg, False, Nothing, "", False, DorleZaConstants.TransTypeIndex.Write_Off_Unpalletise, True, False) Then
+          If Not l.UnPalletisePack(p.PalletId, PackId, errmsg, False, myDbTransaction, "", False, DorleZaConstants.TransTypeIndex.Write_Off_Unpalletise, True, False) Then
             errmsg = "Failed to unpalletise " & errmsg
             Throw New Exception(errmsg)
           End If

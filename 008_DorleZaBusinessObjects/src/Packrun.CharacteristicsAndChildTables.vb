@@ -473,7 +473,7 @@ Partial Public Class Packrun
     Public ReadOnly Property PackrunInvoiceThroughputLines() As List(Of PackrunInvoiceThroughputLine)
         Get
             Dim packrunInvoiceThroughputLine As New PackrunInvoiceThroughputLine(mSysArgs, mDbTransaction)
-            Return packrunInvoiceThroughputLine.ListAsPackrunInvoiceThroughputLinesByPackrunId(ID, CreatedDateTime)
+            Return packrunInvoiceThroughputLine.ListAsPackrunInvoiceThroughputLinesByPackrunId(ID, DeletedDate)
         End Get
     End Property
 

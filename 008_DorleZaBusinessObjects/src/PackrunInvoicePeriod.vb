@@ -778,9 +778,9 @@ Partial Public Class PackrunInvoicePeriod
     Public ReadOnly Property PackrunInvoiceThroughputLines() As List(Of PackrunInvoiceThroughputLine)
         Get
             Dim line As New PackrunInvoiceThroughputLine(mSysArgs, mDbTransaction)
-            ' Like the packaging list, this runs a fresh query on every read, using the
-            ' period's CreatedDateTime.
-            Return line.ListAsPackrunInvoiceThroughputLinesByPackrunInvoicePeriodId(CInt(Me.ID), Me.CreatedDateTime)
+            ' Like the packaging list, this runs a fresh query on every read, but it uses the
+            ' period's DeletedDate.
+            Return line.ListAsPackrunInvoiceThroughputLinesByPackrunInvoicePeriodId(CInt(Me.ID), Me.DeletedDate)
         End Get
     End Property
 

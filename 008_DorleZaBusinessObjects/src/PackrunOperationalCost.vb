@@ -196,7 +196,8 @@ Public Class PackrunOperationalCost
 
     Public Function GetBusinessObject(ByVal objectId As Integer) As BaseBusinessClass Implements ICharacteristicParent.GetBusinessObject
         Dim costLine As New PackrunOperationalCost(mSysArgs, mDbTransaction)
-        costLine.OpenRecord(objectId)
+        Dim result As IMethodResult = costLine.OpenRecord(objectId)
+        If result.Result <> IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException("Unable to open " & costLine.ClassNameAsWords & " record. " & result.ErrorMessage)
         Return costLine
     End Function
 

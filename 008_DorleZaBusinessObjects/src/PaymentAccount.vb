@@ -1786,7 +1786,8 @@ Partial Public Class PaymentAccount
     Public Function GetBusinessObject(ByVal objectId As Integer) As Torvovia.Core.BaseBusinessClass Implements DorleZa.Interfaces.ICharacteristicParent.GetBusinessObject
 
         Dim objPaymentAccount As PaymentAccount = New PaymentAccount(mSysArgs, mDbTransaction)
-        objPaymentAccount.OpenRecord(objectId)
+        Dim result As Torvovia.Interfaces.IMethodResult = objPaymentAccount.OpenRecord(objectId)
+        If result.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException("Unable to open " & objPaymentAccount.ClassNameAsWords & " record. " & result.ErrorMessage)
         Return objPaymentAccount
 
     End Function

@@ -1705,7 +1705,8 @@ Public Class PaymentAccountOperationalCost
     End Property
     Public Function GetBusinessObject(objectId As Integer) As BaseBusinessClass Implements ICharacteristicParent.GetBusinessObject
         Dim object_ As New PaymentAccountOperationalCost(mSysArgs, mDbTransaction)
-        object_.OpenRecord(objectId)
+        Dim result As IMethodResult = object_.OpenRecord(objectId)
+        If result.Result <> IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException("Unable to open " & object_.ClassNameAsWords & " record. " & result.ErrorMessage)
         Return object_
     End Function
 

@@ -1596,7 +1596,8 @@ Public Class PaymentPoolOperationalCost
 
 
         Dim record As New PaymentPoolOperationalCost(mSysArgs, mDbTransaction)
-        record.OpenRecord(objectId)
+        Dim result As IMethodResult = record.OpenRecord(objectId)
+        If result.Result <> IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException("Unable to open " & record.ClassNameAsWords & " record. " & result.ErrorMessage)
         Return record
 
     End Function

@@ -1771,12 +1771,13 @@ Public Class PurchaseOrderSundryCost
     End Function
 
     ''' <summary>
-    ''' The OpenRecord result is not checked, so callers get the instance whether or not the
-    ''' open succeeded.
+    ''' The OpenRecord result is checked, so callers get the instance only when the open
+    ''' succeeded; otherwise an ApplicationException is thrown.
     ''' </summary>
     Public Function GetBusinessObject(objectId As Integer) As Core.BaseBusinessClass Implements ICharacteristicParent.GetBusinessObject
         Dim businessObject As New PurchaseOrderSundryCost(mSysArgs, mDbTransaction)
-        businessObject.OpenRecord(objectId)
+        Dim result As IMethodResult = businessObject.OpenRecord(objectId)
+        If result.Result <> IMethodResult.MethodResultStatus.Success Then Throw New ApplicationException("Unable to open " & businessObject.ClassNameAsWords & " record. " & result.ErrorMessage)
         Return businessObject
     End Function
 

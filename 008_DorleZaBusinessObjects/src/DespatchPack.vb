@@ -795,9 +795,13 @@ Imports System.ComponentModel
                         Dim nChecked As Integer = CInt(checkedValues(v))
                         '
                         .ClearFilterParameters()
+                        .DespatchId = nParentId
+                        .PackId = nChecked
                         '
                         If RecordExists(args) = False Then
                             AddNew()
+                            DespatchId = nParentId
+                            PackId = nChecked
                             Dim oRet As IMethodResult = SaveRecord(False)
                             If oRet.Result <> IMethodResult.MethodResultStatus.Successful Then
                                 Return oRet

@@ -409,8 +409,12 @@ Public Class PalletMarket
             For i As Integer = 0 To checkedValues.Length - 1
                 Dim val As Integer = CInt(checkedValues(i))
                 .ClearFilterParameters()
+                .PalletId("=") = intParent
+                .MarketId("=") = val
                 If RecordExists(filterArgs) = False Then
                     AddNew()
+                    PalletId = intParent
+                    MarketId = val
                     ' Events are not broadcast for rows added from a checked list.
                     Dim val1 As IMethodResult = SaveRecord(False)
                     If val1.Result <> IMethodResult.MethodResultStatus.Successful Then
@@ -421,7 +425,8 @@ Public Class PalletMarket
             For i As Integer = 0 To unCheckedValues.Length - 1
                 Dim val As Integer = CInt(unCheckedValues(i))
                 .ClearFilterParameters()
-                .Id("=") = val
+                .PalletId("=") = intParent
+                .MarketId("=") = val
                 If RecordExists(filterArgs) Then
                     ' EnforceDelete is set on this instance and stays set after the loop returns.
                     EnforceDelete = True

@@ -480,8 +480,12 @@ Public Class PaymentPoolCustomer
 					For i As Integer = 0 To checkedValues.Length - 1
 						Dim checkedId As Integer = CInt(checkedValues(i))
 						.ClearFilterParameters()
+						.PaymentPoolId = parentIdValue
+						.CustomerId = checkedId
 						If Not Me.RecordExists(filterArgs) Then
 							Me.AddNew()
+							Me.PaymentPoolId = parentIdValue
+							Me.CustomerId = checkedId
 							Dim saveResult As IMethodResult = Me.SaveRecord(False)
 							If saveResult.Result <> IMethodResult.MethodResultStatus.Success Then Return saveResult
 						End If
@@ -489,7 +493,8 @@ Public Class PaymentPoolCustomer
 					For i As Integer = 0 To unCheckedValues.Length - 1
 						Dim unCheckedId As Integer = CInt(unCheckedValues(i))
 						.ClearFilterParameters()
-						.Id = unCheckedId
+						.PaymentPoolId = parentIdValue
+						.CustomerId = unCheckedId
 						If Me.RecordExists(filterArgs) Then
 							' EnforceDelete is left True on this instance after the loop.
 							Me.EnforceDelete = True

@@ -417,9 +417,13 @@ Public Class PaymentPoolGrade
             'Add any new records...
             For Each otherId As Integer In checkedValues
                 .ClearFilterParameters()
+                .PaymentPoolId("=") = paymentPoolGradeId
+                .GradeId("=") = otherId
 
                 If Not RecordExists(resultArgs) Then
                     AddNew()
+                    PaymentPoolId = paymentPoolGradeId
+                    GradeId = otherId
                     Dim mr As IMethodResult = SaveRecord(False)
                     ' A failed save returns at once. Records saved earlier in the loop stay
                     ' saved unless an enclosing transaction rolls them back.
@@ -430,7 +434,8 @@ Public Class PaymentPoolGrade
             'Remove any out of date records...
             For Each otherId As Integer In unCheckedValues
                 .ClearFilterParameters()
-                .Id("=") = otherId
+                .PaymentPoolId("=") = paymentPoolGradeId
+                .GradeId("=") = otherId
 
                 If RecordExists(resultArgs) = True Then
                     ' Record exists then should be deleted

@@ -513,9 +513,13 @@ Public Class PaymentPoolGrowingRegion
 						intId = CInt(checkedValues(i))
 						' Check existence of each.
 						.ClearFilterParameters()
+						.PaymentPoolId("=") = intParentId
+						.GrowingRegionId("=") = intId
 						If Not RecordExists(myFilterArguments) Then
 							' Insert record.
 							AddNew()
+							PaymentPoolId = intParentId
+							GrowingRegionId = intId
 							Dim saveResult As IMethodResult = SaveRecord(False)
 							If Not (saveResult.Result = IMethodResult.MethodResultStatus.Pass) Then
 								Return saveResult
@@ -527,7 +531,8 @@ Public Class PaymentPoolGrowingRegion
 						intId = CInt(unCheckedValues(i))
 						' Remove each record where it exists.
 						.ClearFilterParameters()
-						.Id("=") = intId
+						.PaymentPoolId("=") = intParentId
+						.GrowingRegionId("=") = intId
 						If RecordExists(myFilterArguments) Then
 							EnforceDelete = True
 							Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(myFilterArguments, False, True)

@@ -507,11 +507,15 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
                         Dim checkedId = CInt(checkedValues(index))
                         .ClearFilterParameters()
+                        .PaymentPoolId("=") = parentIdValue
+                        .ProductSizeId("=") = checkedId
 
                         ' RecordExists is checked before each insert so that a value already
                         ' linked is not added twice.
                         If Not Me.RecordExists(filterArguments) Then
                             Me.AddNew()
+                            Me.PaymentPoolId = parentIdValue
+                            Me.ProductSizeId = checkedId
                             Dim saveResult = Me.SaveRecord(False)
                             ' The first failed save stops the loop. Links already saved
                             ' earlier in the loop are not undone here.
@@ -526,7 +530,8 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                         Dim uncheckedid = CInt(unCheckedValues(index))
 
                         .ClearFilterParameters()
-                        .Id("=") = uncheckedid
+                        .PaymentPoolId("=") = parentIdValue
+                        .ProductSizeId("=") = uncheckedid
 
                         If Me.RecordExists(filterArguments) Then
                             ' EnforceDelete stays True on this instance after the loop. Later

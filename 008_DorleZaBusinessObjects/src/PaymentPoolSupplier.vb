@@ -640,8 +640,12 @@ Public Class PaymentPoolSupplier
             For i As Integer = 0 To checkedValues.Length - 1
                 newId = CType(checkedValues(i), Integer)
                 .ClearFilterParameters()
+                .PaymentPoolId = attribId
+                .SupplierId = newId
                 If Not Me.RecordExists(filters) Then
                     AddNew()
+                    PaymentPoolId = attribId
+                    SupplierId = newId
                     Dim result As IMethodResult = SaveRecord(False)
                     If result.Result <> IMethodResult.MethodResultStatus.Success Then
                         Return result
@@ -653,7 +657,8 @@ Public Class PaymentPoolSupplier
             For i As Integer = 0 To unCheckedValues.Length - 1
                 removedId = CType(unCheckedValues(i), Integer)
                 .ClearFilterParameters()
-                .Id = removedId
+                .PaymentPoolId = attribId
+                .SupplierId = removedId
                 If Me.RecordExists(filters) Then
                     EnforceDelete = True
                     Dim result As IMethodResult = DeleteRecordsByFilterArguments(filters, False, True)

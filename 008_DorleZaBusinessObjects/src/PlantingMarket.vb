@@ -1674,9 +1674,13 @@ Public Class PlantingMarket
             Dim checkedId As Integer = CInt(checkedValues(i))
 
             .ClearFilterParameters()
+            .PlantingId("=") = id
+            .MarketId("=") = checkedId
 
             If Not RecordExists(filterArgs) Then
               AddNew()
+              PlantingId = id
+              MarketId = checkedId
               Dim result As IMethodResult = SaveRecord(broadCastEvents:=False)
 
               If result.Result <> IMethodResult.MethodResultStatus.Success Then
@@ -1691,7 +1695,8 @@ Public Class PlantingMarket
             Dim uncheckedId As Integer = CInt(unCheckedValues(i))
 
             .ClearFilterParameters()
-            .Id("=") = uncheckedId
+            .PlantingId("=") = id
+            .MarketId("=") = uncheckedId
 
             If RecordExists(filterArgs) Then
               ' EnforceDelete stays True on this instance after the loop. Later DeleteRecord and

@@ -890,9 +890,13 @@ Imports System.Runtime.Serialization
                     For i As Integer = 0 To length
                         Dim checkedVal As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .ProductIssueId("=") = parentIdValue
+                        .PalletId("=") = checkedVal
 
                         If Me.RecordExists(filterArgs) = False Then
                             AddNew()
+                            ProductIssueId = parentIdValue
+                            PalletId = checkedVal
                             Dim res As IMethodResult = SaveRecord(False)
 
                             If Not res.Result = IMethodResult.MethodResultStatus.Successful Then Return res
@@ -902,7 +906,8 @@ Imports System.Runtime.Serialization
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim uncheckedVal As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
-                        .Id("=") = uncheckedVal
+                        .ProductIssueId("=") = parentIdValue
+                        .PalletId("=") = uncheckedVal
                         If Me.RecordExists(filterArgs) = True Then
                             EnforceDelete = True
                             Dim res As IMethodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -449,8 +449,12 @@ Public Class ReworkPackrunTemplateHandlingUnit
 
         For Each id As Integer In checkedValues
             fp.ClearFilterParameters()
+            fp.ReworkPackrunTemplateId("=") = tid
+            fp.HandlingUnitId("=") = id
             If Not RecordExists(filterArgs) Then
                 Me.AddNew()
+                Me.ReworkPackrunTemplateId = tid
+                Me.HandlingUnitId = id
                 ' Events are suppressed per item so a large checked list does not broadcast once
                 ' for every row.
                 result = SaveRecord(False) 'To avoid excess events
@@ -462,7 +466,8 @@ Public Class ReworkPackrunTemplateHandlingUnit
 
         For Each id As Integer In unCheckedValues
             fp.ClearFilterParameters()
-            fp.Id("=") = id
+            fp.ReworkPackrunTemplateId("=") = tid
+            fp.HandlingUnitId("=") = id
             If RecordExists(filterArgs) Then
                 ' EnforceDelete stays True on this instance after the loop. Later deletes through
                 ' it skip the already-deleted shortcut, and GetDeleteFilterArguments clears the

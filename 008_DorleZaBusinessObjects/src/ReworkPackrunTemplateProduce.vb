@@ -529,11 +529,15 @@ Select Case mSysArgs.ClientType
                     Dim _Id As Integer = checkedValues(i)
                     ' Check if record on DB
                     .ClearFilterParameters()
+                    .ReworkPackrunTemplateId("=") = _ParentId
+                    .ProduceId("=") = _Id
                     ' Each missing record is added with AddNew and saved without broadcasting. The
                     ' first failed save stops the loop and is returned, and earlier saves are not
                     ' undone here.
                     If Not RecordExists(_filterArgs) Then
                         AddNew()
+                        ReworkPackrunTemplateId = _ParentId
+                        ProduceId = _Id
                         _RtnResult = SaveRecord(False)
                         If _RtnResult.Result <> IMethodResult.MethodResultStatus.Successful Then
                             Return _RtnResult
@@ -545,7 +549,8 @@ Select Case mSysArgs.ClientType
                 For i = 0 To unCheckedValues.Length - 1
                     Dim _Id As Integer = unCheckedValues(i)
                     .ClearFilterParameters()
-                    .Id("=") = _Id
+                    .ReworkPackrunTemplateId("=") = _ParentId
+                    .ProduceId("=") = _Id
                     ' Check if record on DB, if so we have to delete it
                     If RecordExists(_filterArgs) Then
                         ' EnforceDelete stays True on this instance after the loop, so later

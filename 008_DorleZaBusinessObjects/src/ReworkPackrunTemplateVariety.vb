@@ -799,8 +799,12 @@ Public Class ReworkPackrunTemplateVariety
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim lngListId As Integer = checkedValues(i)
                         .ClearFilterParameters()
+                        .ReworkPackrunTemplateId("=") = lngMemberId
+                        .VarietyId("=") = lngListId
                         If Not RecordExists(mFilterArgs) Then
                             Call AddNew()
+                            ReworkPackrunTemplateId = lngMemberId
+                            VarietyId = lngListId
                             Dim result As IMethodResult = SaveRecord(False)
                             If result.Result <> IMethodResult.MethodResultStatus.Ok Then
                                 Return result
@@ -811,7 +815,8 @@ Public Class ReworkPackrunTemplateVariety
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim lngListId As Integer = unCheckedValues(i)
                         .ClearFilterParameters()
-                        .Id("=") = lngListId
+                        .ReworkPackrunTemplateId("=") = lngMemberId
+                        .VarietyId("=") = lngListId
                         If RecordExists(mFilterArgs) Then
                             EnforceDelete = True
                             Dim result As IMethodResult = DeleteRecordsByFilterArguments(mFilterArgs, False, True)

@@ -655,9 +655,13 @@ Dim value As Integer = checkedValues(i)
 
 With filterArgs
 .ClearFilterParameters()
+.ServiceInvoiceServiceTypeId("=") = CInt(parentId)
+.GradeId("=") = value
 			
 If Not RecordExists(filterArgs) Then	
 			AddNew()
+			ServiceInvoiceServiceTypeId = CInt(parentId)
+			GradeId = value
 	
 				Dim result As IMethodResult = SaveRecord(False)
 	If result.Result <> MethodResultStatus.Success Then
@@ -672,7 +676,8 @@ Dim value As Integer = unCheckedValues(i)
 
 With filterArgs
 .ClearFilterParameters()
-.Id("=") = value
+.ServiceInvoiceServiceTypeId("=") = CInt(parentId)
+.GradeId("=") = value
 
 If RecordExists(filterArgs) Then
 	EnforceDelete = True

@@ -476,6 +476,8 @@ Public Class ServiceInvoiceServiceTypePackrunType
             For n As Integer = 0 To checkedValues.Length - 1
                 value = checkedValues(n)
                 .ClearFilterParameters()
+                .ServiceInvoiceServiceTypeId("=") = iParentID
+                .PackrunTypeId("=") = value
 
                 If Me.RecordExists(args) Then
                     Continue For
@@ -484,6 +486,8 @@ Public Class ServiceInvoiceServiceTypePackrunType
                 ' AddNew replaces this instance's row, so the record the object held before is
                 ' dropped.
                 Me.AddNew()
+                Me.ServiceInvoiceServiceTypeId = iParentID
+                Me.PackrunTypeId = value
                 Dim resultResultSaveRecord As IMethodResult = Me.SaveRecord(False)
 
                 If resultResultSaveRecord.Result <> IMethodResult.MethodResultStatus.Success Then
@@ -495,7 +499,8 @@ Public Class ServiceInvoiceServiceTypePackrunType
             For n As Integer = 0 To unCheckedValues.Length - 1
                 value = unCheckedValues(n)
                 .ClearFilterParameters()
-                .Id("=") = value
+                .ServiceInvoiceServiceTypeId("=") = iParentID
+                .PackrunTypeId("=") = value
 
                 If Me.RecordExists(args) = False Then
                     Continue For

@@ -438,8 +438,12 @@ Imports System.ComponentModel
 					For i = 0 To checkedValues.Length - 1
 						Dim id = CInt(checkedValues(i))
 						.ClearFilterParameters()
+						.ServiceInvoiceTemplateLineId("=") = value
+						.ProductId("=") = id
 						If Not RecordExists(filterArgs) Then
 							AddNew()
+							ServiceInvoiceTemplateLineId = value
+							ProductId = id
 							' False suppresses a broadcast for each row added.
 							Dim result = SaveRecord(False)
 							If result.Result <> IMethodResult.MethodResultStatus.Good Then Return result
@@ -448,7 +452,8 @@ Imports System.ComponentModel
 					For i = 0 To unCheckedValues.Length - 1
 						Dim id = CInt(unCheckedValues(i))
 						.ClearFilterParameters()
-						.Id("=") = id
+						.ServiceInvoiceTemplateLineId("=") = value
+						.ProductId("=") = id
 						If RecordExists(filterArgs) Then
 							' EnforceDelete stays True on this instance after the loop. Later
 							' DeleteRecord calls on the same object skip the already-deleted

@@ -568,9 +568,13 @@ Public Class SundryCostTypeGrade
       For I As Integer = 0 To checkedValues.Length - 1
         Dim child_id As Integer = CInt(checkedValues(I))
         .ClearFilterParameters()
+        .SundryCostTypeId = parentIdValue
+        .GradeId = child_id
 
 				If Not RecordExists(filterArgs) Then
           AddNew()
+          SundryCostTypeId = parentIdValue
+          GradeId = child_id
           Dim mthdResults As IMethodResult = SaveRecord(False)
           If mthdResults.Result <> IMethodResult.MethodResultStatus.Success Then
             Return mthdResults
@@ -582,7 +586,8 @@ Public Class SundryCostTypeGrade
         'Note set UnMark all leaves these records are to be deleted 
         Dim child_id As Integer = CInt(unCheckedValues(I))
         .ClearFilterParameters()
-        .Id = child_id
+        .SundryCostTypeId = parentIdValue
+        .GradeId = child_id
 
 				If RecordExists(filterArgs) Then
           Me.EnforceDelete = True

@@ -609,8 +609,12 @@ Public Class SundryCostTypeHandlingUnit
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim value As Integer = checkedValues(i)
                         .ClearFilterParameters()
+                        .SundryCostTypeId("=") = parentIdValue
+                        .HandlingUnitId("=") = value
                         If Not RecordExists(filterArgs) Then
                             Me.AddNew()
+                            Me.SundryCostTypeId = parentIdValue
+                            Me.HandlingUnitId = value
                             Dim methodResult As IMethodResult = SaveRecord(False)
                             If methodResult.Result <> IMethodResult.MethodResultStatus.OK Then
                                 Return methodResult
@@ -620,7 +624,8 @@ Public Class SundryCostTypeHandlingUnit
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim value As Integer = unCheckedValues(i)
                         .ClearFilterParameters()
-                        .Id("=") = value
+                        .SundryCostTypeId("=") = parentIdValue
+                        .HandlingUnitId("=") = value
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim methodResult As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

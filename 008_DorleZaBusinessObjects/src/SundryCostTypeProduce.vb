@@ -522,8 +522,12 @@ Public Class SundryCostTypeProduce
                     For checked = 0 To checkedValues.Length - 1
                         unChecked = CInt(checkedValues(checked))
                         .ClearFilterParameters()
+                        .SundryCostTypeId("=") = parentIdForListStoredInDatabase
+                        .ProduceId("=") = unChecked
                         If Not RecordExists(filterArgs) Then
                             AddNew()
+                            SundryCostTypeId = parentIdForListStoredInDatabase
+                            ProduceId = unChecked
                             Dim res As IMethodResult = SaveRecord(False)
                             If res.Result <> IMethodResult.MethodResultStatus.Successful Then Return res
                         End If
@@ -532,7 +536,8 @@ Public Class SundryCostTypeProduce
                     For unChecked = 0 To unCheckedValues.Length - 1
                         checked = CInt(unCheckedValues(unChecked))
                         .ClearFilterParameters()
-                        .Id("=") = checked
+                        .SundryCostTypeId("=") = parentIdForListStoredInDatabase
+                        .ProduceId("=") = checked
                         If RecordExists(filterArgs) Then
                             EnforceDelete = True
                             Dim res As IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)

@@ -595,10 +595,14 @@ Public Class SupplierCostsTemplates : Inherits BaseBusinessClass
                     For n As Integer = 0 To checkedValues.Length - 1
                         Dim value As Integer = CInt(checkedValues(n))
                         .ClearFilterParameters()
+                        .SupplierId = intParentId
+                        .OperationalCostTemplateId = value
 
 
                         If Not RecordExists(filterArgs) Then
                             AddNew()
+                            SupplierId = intParentId
+                            OperationalCostTemplateId = value
                             Dim ret As IMethodResult = SaveRecord(False)
                             If ret.Result <> IMethodResult.MethodResultStatus.Successful Then
                                 Return ret
@@ -610,7 +614,8 @@ Public Class SupplierCostsTemplates : Inherits BaseBusinessClass
                     For n As Integer = 0 To unCheckedValues.Length - 1
                         Dim value As Integer = CInt(unCheckedValues(n))
                         .ClearFilterParameters()
-                        .Id = value
+                        .SupplierId = intParentId
+                        .OperationalCostTemplateId = value
 
 
                         If RecordExists(filterArgs) Then

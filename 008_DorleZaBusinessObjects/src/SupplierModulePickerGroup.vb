@@ -568,8 +568,12 @@ Public Class SupplierModulePickerGroup
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim checkedId As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .SupplierModuleId = configId
+                        .PickerGroupId = checkedId
                         If Not RecordExists(filterArgs) Then
                             AddNew()
+                            SupplierModuleId = configId
+                            PickerGroupId = checkedId
                             Dim mr As IMethodResult = SaveRecord(False)
                             If mr.Result <> MethodResultStatus.Successful Then Return mr
                         End If
@@ -579,7 +583,8 @@ Public Class SupplierModulePickerGroup
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
-                        .Id = unCheckedId
+                        .SupplierModuleId = configId
+                        .PickerGroupId = unCheckedId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays True on this instance afterwards, so it also
                             ' affects later DeleteRecord and DeleteRecordsBy calls made through

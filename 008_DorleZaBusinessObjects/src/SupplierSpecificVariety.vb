@@ -595,8 +595,12 @@ Public Class SupplierSpecificVariety
                     For i = 0 To checkedValues.Length - 1
                         Dim checkedValue As Integer = CType(checkedValues(i), Integer)
                         .ClearFilterParameters()
+                        .SupplierId = parentID1
+                        .VarietyId = checkedValue
                         If Not Me.RecordExists(filterArgs) Then
                             Me.AddNew()
+                            Me.SupplierId = parentID1
+                            Me.VarietyId = checkedValue
 
                             Dim methodResult As IMethodResult = Me.SaveRecord(False)
                             If methodResult.Result <> IMethodResult.MethodResultStatus.Successful Then
@@ -607,7 +611,8 @@ Public Class SupplierSpecificVariety
                     For i = 0 To unCheckedValues.Length - 1
                         Dim unCheckedValue As Integer = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
-                        .Id = unCheckedValue
+                        .SupplierId = parentID1
+                        .VarietyId = unCheckedValue
                         If Me.RecordExists(filterArgs) Then
                             ' EnforceDelete stays set on this instance after the loop.
                             Me.EnforceDelete = True

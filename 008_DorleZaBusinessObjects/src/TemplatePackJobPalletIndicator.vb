@@ -457,9 +457,13 @@ Public Class TemplatePackJobPalletIndicator
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim iCheckedId As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .TemplatePackJobId("=") = iParentId
+                        .PalletIndicatorId("=") = iCheckedId
                         If Not RecordExists(FilterArgs) Then
                             'The record doesn't exist so add it
                             AddNew()
+                            TemplatePackJobId = iParentId
+                            PalletIndicatorId = iCheckedId
 
                             Dim iResult As IMethodResult = SaveRecord(False)
                             If iResult.Result <> IMethodResult.MethodResultStatus.Success Then
@@ -471,7 +475,8 @@ Public Class TemplatePackJobPalletIndicator
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim iCheckedId As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
-                        .Id("=") = iCheckedId
+                        .TemplatePackJobId("=") = iParentId
+                        .PalletIndicatorId("=") = iCheckedId
 
                         If RecordExists(FilterArgs) Then
                             'the record is being unchecked so delete it 
@@ -871,10 +876,10 @@ Public Class TemplatePackJobPalletIndicator
                 sOrderBy = ""
                 sSql = "SELECT " &
                     " [dbo].[TemplatePackJobPalletIndicator].TemplatePackJobPalletIndicatorId As [ID], " &
-                    "[dbo].[TemplatePackJob]." &
+                    "[dbo].[TemplatePackJob].TemplatePackJobId" &
                 " AS [Template Pack Job] FROM [dbo].[TemplatePackJobPalletIndicator] " &
                 " LEFT OUTER JOIN [dbo].[TemplatePackJob] ON [dbo].[TemplatePackJobPalletIndicator].TemplatePackJobId = [dbo].[TemplatePackJob].TemplatePackJobId"
-                sOrderBy = " ORDER BY dbo.TemplatePackJob. ASC"
+                sOrderBy = " ORDER BY dbo.TemplatePackJob.TemplatePackJobId ASC"
 
             Case Else
                 Throw New NotImplementedException("filterArgs.OptionalStringArgument not supported.")

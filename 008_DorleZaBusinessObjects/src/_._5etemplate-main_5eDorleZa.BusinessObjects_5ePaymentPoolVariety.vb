@@ -652,9 +652,13 @@ Public Class PaymentPoolVariety
                     For i As Integer = 0 To (checkedValues.Length - 1)
                         lngItemKey = checkedValues(i)
                         .ClearFilterParameters()
+                        .PaymentPoolId("=") = CInt(parentId)
+                        .VarietyId("=") = lngItemKey
 
                         If Not RecordExists(filter) Then
                             AddNew()
+                            PaymentPoolId = CInt(parentId)
+                            VarietyId = lngItemKey
                             res = SaveRecord(False)
                             If res.Result <> IMethodResult.MethodResultStatus.Success Then
                                 Return res
@@ -668,7 +672,8 @@ Public Class PaymentPoolVariety
                     For i As Integer = 0 To (unCheckedValues.Length - 1)
                         lngItemKey = unCheckedValues(i)
                         .ClearFilterParameters()
-                        .Id("=") = lngItemKey
+                        .PaymentPoolId("=") = CInt(parentId)
+                        .VarietyId("=") = lngItemKey
                         If RecordExists(filter) Then
                             ' Enforce the delete to bypass any built in deleting rules
                             EnforceDelete = True

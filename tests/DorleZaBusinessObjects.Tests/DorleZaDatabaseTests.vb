@@ -110,4 +110,19 @@ Public Class DorleZaDatabaseTests
         Assert.True(New FacilityCostsTemplate(_app.SysArgs).RecordExists(facilityOnesLink))
     End Sub
 
+    <Fact>
+    Public Sub AStoredPackoutReportTextIsEditedWithinItsOwnDates()
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, _installed.Value.Result)
+        _app.SysArgs.AppUserId = 1
+        Dim text As New PackoutReportText(_app.SysArgs) With {.ReportText = "March", .PackedOnFrom = #2026-03-01#, .PackedOnTo = #2026-03-31#}
+        Dim saved As IMethodResult = text.SaveRecord()
+        Assert.True(saved.Result = IMethodResult.MethodResultStatus.Success, saved.ErrorMessage & saved.ToValidationString())
+
+        Dim edited As New PackoutReportText(_app.SysArgs)
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, edited.OpenRecord(text.ID).Result)
+        edited.ReportText = "March packs"
+        saved = edited.SaveRecord()
+        Assert.True(saved.Result = IMethodResult.MethodResultStatus.Success, saved.ErrorMessage & saved.ToValidationString())
+    End Sub
+
 End Class

@@ -254,7 +254,6 @@ End Class
 Public Class WebPortalEmailManager
     Inherits EmailManager
     Private _sysArgs As ISystemArguments
-    Private _asyncResult As IAsyncResult
 
     Private _order As Order
     Private _Attachment As Stream
@@ -310,7 +309,7 @@ Public Class WebPortalEmailManager
             End Select
             ' BeginInvoke runs the send on a thread-pool thread, so this returns before the email
             ' goes out. Any failure stays inside the send method's Try.
-            _asyncResult = asyncMethod.BeginInvoke(New AsyncCallback(AddressOf CallbackComplete), Nothing)
+            asyncMethod.BeginInvoke(New AsyncCallback(AddressOf CallbackComplete), Nothing)
         End If
     End Sub
 

@@ -1632,7 +1632,7 @@ UIHint("HiddenInput")>
                          "ON Planting.SeasonId = Season.SeasonId"
     Dim strSQLWhere As String = CreateWhereFromArrayList(args)
     Using cmd As DbCommand = CreateCommand(mDb, mDbTransaction, args, strSQL, strSQLWhere, String.Empty, String.Empty)
-      Return CInt(ExecuteDataTable(mSysArgs, mDbTransaction, cmd).Rows(0)(0))
+      Return ExecuteScalar(Of Integer)(mSysArgs, mDbTransaction, cmd, 0)
     End Using
   End Function
 #End Region

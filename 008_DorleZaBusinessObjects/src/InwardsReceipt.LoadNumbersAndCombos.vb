@@ -203,8 +203,7 @@ Facility ON InwardsReceipt.DestinationFacilityId = Facility.FacilityId"
         transManager.Process(processArgs)
       End If
 
-      Dim receiptUpdater As New InwardsReceipt(mSysArgs, trans)
-      receiptUpdater.SetInwardsReceiptAsReceived(receiptId, palletPackIds)
+      SetInwardsReceiptAsReceived(receiptId, palletPackIds, trans)
 
 
       trans.Commit()
@@ -227,7 +226,7 @@ Facility ON InwardsReceipt.DestinationFacilityId = Facility.FacilityId"
     Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
   End Function
 
-  Private Function SetInwardsReceiptAsReceived(receiptId As Integer, packIds As List(Of Integer)) As IMethodResult
+  Private Function SetInwardsReceiptAsReceived(receiptId As Integer, packIds As List(Of Integer), trans As DbTransaction) As IMethodResult
 
     'update the inwards pack and auto pack status to inwarded\putdownconfirmed
     '1000 limit because of sql server parameter limit
@@ -237,9 +236,9 @@ Facility ON InwardsReceipt.DestinationFacilityId = Facility.FacilityId"
     For Each ids In packIds.AsEnumerable.InBatches(1000)
       Dim filter As New Pack.FilterArguments
       filter.AddParameter("[dbo].[Pack]", "PackID", DbType.Int32, ids.ToList, "IN")
-      Using dbCmd As DbCommand = Data.CreateCommand(mDb, mDbTransaction, filter, sqlText)
+      Using dbCmd As DbCommand = Data.CreateCommand(mDb, trans, filter, sqlText)
         mDb.AddInParameter(dbCmd, "PackStatusId", DbType.Int32, PackStatus.PackStatusIndex.Instore)
-        Data.ExecuteNonQuery(mDb, mDbTransaction, dbCmd)
+        Data.ExecuteNonQuery(mDb, trans, dbCmd)
       End Using
     Next
 

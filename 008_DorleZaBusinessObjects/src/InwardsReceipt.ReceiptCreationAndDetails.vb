@@ -43,17 +43,8 @@ Partial Public Class InwardsReceipt
             Dim trackPackagingUsage As Boolean = appRegBo.TrackPackagingUsage
 
             ' When neither registry flag is set, the summaries are left untouched and the result
-            ' is still Success.
-            If usePackagingUsage = False AndAlso trackPackagingUsage = False Then
-                If ourTrans Then
-                    trans.Commit()
-                    mSysArgs.ObjectEvents.CacheObjectTypeCommit()
-                End If
-                Return New MethodResult(IMethodResult.MethodResultStatus.Success)
-            End If
-
-            ' An empty pallet list changes nothing and also returns Success.
-            If palletList.Rows.Count = 0 Then
+            ' is still Success. An empty pallet list changes nothing and also returns Success.
+            If (usePackagingUsage = False AndAlso trackPackagingUsage = False) OrElse palletList.Rows.Count = 0 Then
                 If ourTrans Then
                     trans.Commit()
                     mSysArgs.ObjectEvents.CacheObjectTypeCommit()

@@ -115,8 +115,6 @@ Public Class IxvinixScale
             Dim weight As Double
             If Not Double.TryParse(lcValue, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, weight) Then Throw New Exception
 
-            DataBuffer = String.Empty
-
             ' RawInput holds the full joined frame, not just the last fragment.
             Return New IHardwarePeripheralInputHandler.InputResult With {.Weight = weight, .Valid = True, .RawInput = value}
 
@@ -232,8 +230,6 @@ Public Class EvvazoScale
 
             Dim weight As Double
             If Not Double.TryParse(value, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, weight) Then Throw New Exception
-
-            DataBuffer = String.Empty
 
             Return New IHardwarePeripheralInputHandler.InputResult With {.Weight = weight, .Valid = True}
 

@@ -485,7 +485,7 @@ Partial Public Class Order
                 Dim ol As New OrderLine(mSysArgs, mDbTransaction)
                 Dim orderLineFilterArgs As New OrderLine.FilterArguments
                 orderLineFilterArgs.ProductId("=") = prodId
-                orderLineFilterArgs.FilterParameters.Add(New FilterParameter("[dbo].[OrderLine]", "OrderID", DbType.Int32, orderId))
+                orderLineFilterArgs.OrderId("=") = orderId
                 ' An existing line for the mapped product is returned as it is and no new line is
                 ' created.
                 If ol.OpenRecordByFilterArguments(orderLineFilterArgs).IsSuccessful Then

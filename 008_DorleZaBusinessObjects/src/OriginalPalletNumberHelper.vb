@@ -40,7 +40,8 @@ Public Class OriginalPalletNumberHelper
                 Dim OriginalPallets As IEnumerable(Of DataRow) = Nothing
                 ' The row's pallet is itself an origin, so the pallets made from it supply the
                 ' values.
-                If palletIdsFromResultSet.Contains(currentPalletId) Then
+                Dim rowIsOrigin As Boolean = palletIdsFromResultSet.Contains(currentPalletId)
+                If rowIsOrigin Then
                     OriginalPallets = From dr As DataRow In DtAllOriginalPalletItems
                                       Where dr.Item("SourcePalletId") = currentPalletId
                 Else
@@ -74,7 +75,6 @@ Public Class OriginalPalletNumberHelper
                     ' add or update fields for original values
                     ' A row whose own pallet is an origin keeps its Weight and Quantity: the totals
                     ' above cover only the pallets made from it, not the packs it still holds.
-                    Dim rowIsOrigin As Boolean = palletIdsFromResultSet.Contains(currentPalletId)
                     For Each kp In valueFieldDict
                         ' Weight and Quantity keys receive the totals summed over the pallets sharing this origin.
                         Select Case kp.Key

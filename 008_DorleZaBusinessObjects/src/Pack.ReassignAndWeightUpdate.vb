@@ -444,30 +444,16 @@ Partial Public Class Pack
                         ' 100.
                         If (currentPack.Weight + weightToAdd + availableWeight) > binPalletType.NettWeight Then
                             Throw New Exception("Product cannot be palletised. Cannot overfill bin.")
-                        Else
-                            newPackWeight = currentPack.Weight + weightToAdd
-                            ' Only a total of exactly zero marks the pack for deletion.
-                            If newPackWeight = 0 Then
-                                packsToDelete.Add(currentPack)
-                            End If
-                            .Weight = newPackWeight
                         End If
-                    Else
-                        newPackWeight = currentPack.Weight + weightToAdd
-                        If newPackWeight = 0 Then
-                            packsToDelete.Add(currentPack)
-                        End If
-                        .Weight = newPackWeight
                     End If
-                Else
-                    ' weightToAdd may be negative to reduce the pack; the same zero-total
-                    ' deletion rule applies as in the bin branch.
-                    newPackWeight = currentPack.Weight + weightToAdd
-                    If newPackWeight = 0 Then
-                        packsToDelete.Add(currentPack)
-                    End If
-                    .Weight = newPackWeight
                 End If
+                ' weightToAdd may be negative to reduce the pack. Only a total of exactly zero
+                ' marks the pack for deletion.
+                newPackWeight = currentPack.Weight + weightToAdd
+                If newPackWeight = 0 Then
+                    packsToDelete.Add(currentPack)
+                End If
+                .Weight = newPackWeight
             End With
 
             Dim tms As New TransactionManagerProcessObjects(mSysArgs, tran, packTransHeader)

@@ -913,6 +913,8 @@ Public Class PackoutReportText
 
         ' The list is read through ListAsPackoutReportTexts(Nothing), so no FilterArguments
         ' are involved in choosing which stored records are compared.
+        ' A record is left out of the list it is compared with, so updating a saved record
+        ' does not clash with its own stored row. A new record has ID 0 here.
         Dim cop As IEnumerable(Of PackoutReportText) = (New PackoutReportText(mSysArgs).ListAsPackoutReportTexts).Where(Function(s) CInt(s.ID) <> CInt(Me.ID))
         ' Min and Max throw on an empty sequence, so the range checks run only when at least
         ' one record exists.
@@ -921,19 +923,15 @@ Public Class PackoutReportText
             Dim maxCode As Date = cop.Select(Function(s) s.PackedOnTo).Max
 
             For Each co As PackoutReportText In cop
-                ' A record is skipped when compared with itself, so updating a saved record
-                ' does not clash with its own stored row. A new record has ID 0 here.
-                If CInt(Me.ID) <> CInt(co.ID) Then
-                    ' Two ranges clash when either end of this record falls inside an existing
-                    ' range, or this record contains it, with both bounds inclusive. For example, with an existing
-                    ' 01/03–31/03, a new 15/03–10/04 is rejected because its From lies inside,
-                    ' and a new 31/03–05/04 is rejected too because the shared day counts.
-                    If Me.PackedOnFrom >= co.PackedOnFrom AndAlso Me.PackedOnFrom <= co.PackedOnTo Or
-                        Me.PackedOnTo >= co.PackedOnFrom AndAlso Me.PackedOnTo <= co.PackedOnTo Or
-                        Me.PackedOnFrom <= co.PackedOnFrom AndAlso Me.PackedOnTo >= co.PackedOnTo Then
-                        errors.Add(New ValidateRecordResult("PackedOnFrom", "Packout Report Text falls within an existing date range. Please check for any deleted records that exist."))
+                ' Two ranges clash when either end of this record falls inside an existing
+                ' range, or this record contains it, with both bounds inclusive. For example, with an existing
+                ' 01/03–31/03, a new 15/03–10/04 is rejected because its From lies inside,
+                ' and a new 31/03–05/04 is rejected too because the shared day counts.
+                If Me.PackedOnFrom >= co.PackedOnFrom AndAlso Me.PackedOnFrom <= co.PackedOnTo Or
+                    Me.PackedOnTo >= co.PackedOnFrom AndAlso Me.PackedOnTo <= co.PackedOnTo Or
+                    Me.PackedOnFrom <= co.PackedOnFrom AndAlso Me.PackedOnTo >= co.PackedOnTo Then
+                    errors.Add(New ValidateRecordResult("PackedOnFrom", "Packout Report Text falls within an existing date range. Please check for any deleted records that exist."))
 
-                    End If
                 End If
             Next
 

@@ -348,8 +348,8 @@ WHERE PackrunId = @PackrunId"
 
                 tbl = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, cmd)
                 ' A run counts as a duplicate when at least one of the given graders joins to
-                ' it on the same batch and day.
-                isDuplicate = (tbl.AsEnumerable.Any(Function(r) r.NzInt("count") > 0))
+                ' it on the same batch and day, that is when any run is grouped.
+                isDuplicate = tbl.Rows.Count > 0
             End Using
 
             If Not isDuplicate Then Return False

@@ -235,13 +235,13 @@ Partial Public Class Packrun
     End Function
 
     Public Function GetTippedPallets(ByVal packrunId As Integer) As DataTable
-        ' GROUP BY returns one row per pallet tipped into the run.
+        ' One row per pallet tipped into the run.
         Dim selectStm As String = "SELECT Pallet.TippedPackrunId AS PackrunID, Pallet.PalletId, Pallet.PalletNumber FROM Pallet"
         Dim filterArgs As New List(Of IFilterParameter)
         filterArgs.Add(New FilterParameter("[dbo].[Pallet]", "TippedPackrunId", DbType.Int32, packrunId, "="))
         Dim whereClause As String = Data.CreateWhereFromArrayList(filterArgs)
         Try
-            Using myCmd As DbCommand = Data.CreateCommand(mSysArgs, mDbTransaction, filterArgs, selectStm, whereClause, "", " GROUP BY Pallet.TippedPackrunId, Pallet.PalletId, Pallet.PalletNumber")
+            Using myCmd As DbCommand = Data.CreateCommand(mSysArgs, mDbTransaction, filterArgs, selectStm, whereClause, "", "")
                 Return Data.ExecuteDataTable(mSysArgs, mDbTransaction, myCmd)
             End Using
         Catch ex As Exception

@@ -156,15 +156,6 @@ Partial Public Class Pallet
             End If
             usedPalletNumber = palletNumber
             Return True
-        Catch ex As ArgumentException
-            If MyDbTransaction IsNot Nothing Then
-                If ownTransaction Then
-                    MyDbTransaction.Rollback()
-                End If
-            End If
-            mSysArgs.ObjectEvents.CacheDrop()
-            errmsg = ex.Message
-            Return False
         Catch ex As Exception
             If MyDbTransaction IsNot Nothing Then
                 If ownTransaction Then

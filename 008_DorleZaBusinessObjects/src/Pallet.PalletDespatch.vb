@@ -128,7 +128,7 @@ Partial Public Class Pallet
             Return True
         Catch ex As Exception
             LogAutoTransferMessage("Exception occurred" & ex.Message, False, MethodBase.GetCurrentMethod().Name)
-            If Not blnAlreadyActiveTrans Then
+            If Not blnAlreadyActiveTrans AndAlso trans IsNot Nothing Then
                 trans.Rollback()
             End If
             ' The object event cache is dropped and pack caching stopped even when the
@@ -527,6 +527,7 @@ Partial Public Class Pallet
             Do While ndr.Read
                 ids.Add(ndr.GetInt32(ndr.GetOrdinal("ID")))
             Loop
+            ndr.Close()
             ndr = Nothing
         End Using
         Return ids

@@ -501,6 +501,7 @@ Partial Public Class Pallet
             ' The commit comes before the event release, so listeners only see committed
             ' changes.
             tran.Commit()
+            tran = Nothing
             mSysArgs.ObjectEvents.CacheObjectTypeCommit()
 
             appLog.ExecutionTimeSeconds = CDec((DateTime.UtcNow - datStart).TotalSeconds)

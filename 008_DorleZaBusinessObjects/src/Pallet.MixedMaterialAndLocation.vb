@@ -84,7 +84,7 @@ Partial Public Class Pallet
                             "Product.ProductCode + '-' + Product.ProductDescription AS Product, " & _
                             "PalletType.PalletTypeDescription AS [Pallet Type], " & _
                             "PalletStatus.PalletStatusDescription AS [Pallet Status]" & packWeight & _
-                            ", COUNT(DISTINCT Pack.PackID) AS PackCount, SUM(Pack.Weight) AS NetWeight, " & _
+                            ", COUNT(DISTINCT Pack.PackID) AS PackCount, SUM(Pack.Weight) AS NetWeight, PalletType.TareWeight AS PalletTypeTareWeight, " & _
                             "PalletType.TareWeight + SUM(HandlingUnit.TareWeight) AS TareWeight, " & _
                             "SUM(Pack.Weight) + PalletType.TareWeight + SUM(HandlingUnit.TareWeight) AS GrossWeight, " & _
                             "(SELECT        MAX(TransPallet.CreatedDateTime) AS Expr1 " & _
@@ -137,14 +137,17 @@ Partial Public Class Pallet
         ' Only PackCount, NetWeight, TareWeight and GrossWeight are summed across the group.
         ' Pack Weight and Tip Time keep the values of the chosen row.
         highestPackCount.ElementAtOrDefault(0)!NetWeight = Aggregate g As DataRow In items Into Sum(CDec(g!NetWeight))
-        highestPackCount.ElementAtOrDefault(0)!TareWeight = Aggregate g As DataRow In items Into Sum(CDec(g!TareWeight))
-        highestPackCount.ElementAtOrDefault(0)!GrossWeight = Aggregate g As DataRow In items Into Sum(CDec(g!GrossWeight))
+        Dim extraPalletTare As Decimal = CDec(items.First()!PalletTypeTareWeight) * (items.Count - 1)
+        highestPackCount.ElementAtOrDefault(0)!TareWeight = (Aggregate g As DataRow In items Into Sum(CDec(g!TareWeight))) - extraPalletTare
+        highestPackCount.ElementAtOrDefault(0)!GrossWeight = (Aggregate g As DataRow In items Into Sum(CDec(g!GrossWeight))) - extraPalletTare
 
         ' Rows are copied through ItemArray because a DataRow cannot belong to two tables, and
         ' tempTable is a Clone of returnTable with the same columns.
         tempTable.Rows.Add(highestPackCount.ElementAtOrDefault(0).ItemArray)
 
       Next
+
+      tempTable.Columns.Remove("PalletTypeTareWeight")
 
       Return tempTable
 

@@ -46,7 +46,7 @@ Partial Public Class Pallet
 					FilterArguments.ParentProductId("=") = row.NzInt("ProductId")
 					FilterArguments.DespatchId("=") = row.NzInt("DespatchId")
 
-					Dim dtOriginalMixOrderLine = New vw_DespatchSubProductQuantities(mSysArgs, mDbTransaction).ListAsDataTable(FilterArguments)
+					Dim dtOriginalMixOrderLine = New vw_DespatchSubProductQuantities(mSysArgs, trs).ListAsDataTable(FilterArguments)
 					If dtOriginalMixOrderLine.Rows.Count = 0 Then
 						errMsg = "Unable to find original orderline for mixed product"
 						Throw New ApplicationException(errMsg)
@@ -235,6 +235,7 @@ Partial Public Class Pallet
 
 			Return True
 		Catch ex As Exception
+			errMsg = ex.Message
 			If Not manageTransaction Then
 				If trans IsNot Nothing Then trans.Rollback()
 				If cn IsNot Nothing Then cn.Close()
@@ -306,6 +307,7 @@ Partial Public Class Pallet
 			End If
 			rslt = Nothing
 
+			newPalletNumber = palletObj.FullPalletNumber
 			' A pallet trans is written only in the return mode. In the un-return mode, the
 			' new pallet keeps the Instore status it was created with.
 			If Not unReturnPallet Then
@@ -380,6 +382,7 @@ Partial Public Class Pallet
 
 			Return True
 		Catch ex As Exception
+			errMsg = ex.Message
 			If Not blnExternalTrans Then
 				If trans IsNot Nothing Then trans.Rollback()
 				If cn IsNot Nothing Then cn.Close()

@@ -404,8 +404,8 @@ Partial Public Class Pallet
             ' Only pallets and packs whose DeletedDate is after the current time are returned.
             ' The pack filter is given its own name, separate from the pallet filter on the
             ' same column name.
-            args.FilterParameters.Add(New FilterParameter(Pallet.TABLE_NAME, "DeletedDate", DbType.Date, Now, ">"))
-            args.FilterParameters.Add(New FilterParameter("[dbo].[Pack]", "DeletedDate", DbType.Date, Now, ">", "PackDeletedDate"))
+            args.FilterParameters.Add(New FilterParameter(Pallet.TABLE_NAME, "DeletedDate", DbType.DateTime, Now, ">"))
+            args.FilterParameters.Add(New FilterParameter("[dbo].[Pack]", "DeletedDate", DbType.DateTime, Now, ">", "PackDeletedDate"))
             Dim where As String = Data.CreateWhereFromArrayList(args)
 
             Using command As DbCommand = Data.CreateCommand(mDb, mDbTransaction, args, selectString, where, orderBy, groupBy)

@@ -342,7 +342,7 @@ Partial Public Class Pallet
 		args.Id("=") = ID
 		args.PalletStatusId("=") = 1
 		Dim dataTable = GetOriginalPalletData(args)
-		Return dataTable.Rows.Count > 1
+		Return dataTable.Rows.Cast(Of DataRow)().Select(Function(r) r("PalletId")).Distinct().Count() > 1
 
 	End Function
 
@@ -353,7 +353,7 @@ Partial Public Class Pallet
 	Public Function HasRelatedPallets(args As IFilterArguments) As Boolean
 
 		Dim dataTable = GetOriginalPalletData(args)
-		Return dataTable.Rows.Count > 1
+		Return dataTable.Rows.Cast(Of DataRow)().Select(Function(r) r("PalletId")).Distinct().Count() > 1
 
 	End Function
 
@@ -473,7 +473,7 @@ Pack.ProductID
 
 {If(considerWriteOffs, WriteOffQuery, String.Empty)}
 
-UNION
+UNION ALL
 
 SELECT
 Pallet.PalletId,
@@ -491,24 +491,7 @@ GROUP BY
 Pallet.PalletId,
 Pack.ProductID
 
-UNION
-
-SELECT
-Pallet_1.PalletId,
-Pack.ProductID,
-COUNT(*) AS Quantity
-FROM
-Pallet AS Pallet_1
-INNER JOIN
-Pack ON Pallet_1.SourcePalletId = Pack.PalletID
-WHERE
-(Pallet_1.SourcePalletId > 0)
-GROUP BY
-Pack.ProductID,
-Pallet_1.PalletId,
-Pallet_1.SourcePalletId
-
-	UNION
+	UNION ALL
 
 	                    SELECT
 Pallet_1.PalletId,

@@ -133,10 +133,13 @@ Partial Public Class Pallet
             ' Commit only after every pack has been moved. Any exception rolls back the status
             ' change, the new pallets and the moves together.
             tran.Commit()
+            tran = Nothing
+            mSysArgs.ObjectEvents.CacheObjectTypeCommit()
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch ex As Exception
             If tran IsNot Nothing Then tran.Rollback()
+            mSysArgs.ObjectEvents.CacheDrop()
             Return New MethodResult(IMethodResult.MethodResultStatus.Failed, ex.Message)
         Finally
             If con IsNot Nothing Then con.Close()
@@ -475,6 +478,9 @@ Partial Public Class Pallet
 
             'Now recalculate the pallet Lines for this pallet.
             palletResult = (New Pallet(mSysArgs)).RecalculatePalletLines(palletRecord.ID, tran)
+            If palletResult.Result <> IMethodResult.MethodResultStatus.Success Then
+                Throw New Exception(palletResult.ErrorMessage)
+            End If
 
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception

@@ -283,9 +283,9 @@ Partial Public Class Pallet
         End If
 
         Try
-            ' Only values equal to dispatchId are selected, so the list holds dispatchId once per
-            ' matching despatch pack, duplicates included.
-            Dim dispatchedOrderLineIds As IEnumerable(Of Integer) = (From despatchPack In pallet.DespatchPacks Where despatchPack.DispatchedOrderLineId = dispatchId Select despatchPack.DispatchedOrderLineId)
+            ' The order line ids of the pallet's despatch packs on this despatch are selected,
+            ' once per matching despatch pack, duplicates included.
+            Dim dispatchedOrderLineIds As IEnumerable(Of Integer) = (From despatchPack In pallet.DespatchPacks Where despatchPack.DespatchId = dispatchId Select despatchPack.DispatchedOrderLineId)
 
             'Check if there are any dispatched order lines for the dispatch id.
             If dispatchedOrderLineIds.Count = 0 Then

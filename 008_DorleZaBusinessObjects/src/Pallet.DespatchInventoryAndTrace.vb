@@ -145,7 +145,7 @@ Partial Public Class Pallet
 							End If
 							If unitsReqForPall >= thisPallUnits Then
 								pall("SelectedQuantity") = thisPallUnits
-								pall("SelectedWeight") = wholeWeight
+								pall("SelectedWeight") = If(thisPallUnits = pall.NzDec("Units"), wholeWeight, indWeight * thisPallUnits)
 								pall("Price") = productGroup.Group(iPall)("Price")
 								pall("OrderLineID") = productGroup.Group(iPall).NzInt("OrderLineID")
 								unitsLeft = 0
@@ -228,7 +228,10 @@ Partial Public Class Pallet
 			Dim orderLineID = line.NzInt("OrderLineID")
 			'Find out if there are any pallets with the right supplier, product, packdate that were despatched whole
 			Dim despPallets = inventoryData.AsEnumerable.Where(Function(p) p.NzInt("SupplierId") = supplierId AndAlso p.NzInt("ProductId") = productId AndAlso CDate(p("PackedDate")) = packDate AndAlso p.NzInt("DispatchedOrderLineId") = orderLineID)
-			' CopyToDataTable throws when no despatched pallet matches the line.
+			' A line with no despatched pallet is skipped, as CopyToDataTable throws on an empty sequence.
+			If Not despPallets.Any Then
+				Continue For
+			End If
 			Dim orderedPallets = (From dr In despPallets Order By dr.NzDec("Units") Descending).CopyToDataTable
 			' Abs makes the count positive, whatever the sign of UnitQuantity.
 			Dim unitsRequired As Decimal = Math.Abs(line.NzDec("UnitQuantity"))
@@ -283,8 +286,8 @@ Partial Public Class Pallet
 
 		' SUBSTRING from position 2 drops the leading comma that FOR XML PATH leaves. Packruns
 		' with no grader link are left out by the inner joins.
-		Using cmdPackrunList As DbCommand = CreateCommand(mDb, mDbTransaction, Nothing, "SELECT dbo.Pallet.PalletId, dbo.Packrun.PackrunCode, dbo.PackrunType.PackrunTypeDescription, dbo.Facility.FacilityDescription, dbo.Supplier.SupplierDescription, dbo.Packrun.StartDateTime,
-dbo.PackrunStatus.PackrunStatusDescription, (SELECT SUBSTRING((SELECT ',' + grd.GraderDescription FROM dbo.Grader as grd WHERE grd.GraderId = dbo.PackrunToGrader.GraderId FOR XML PATH('')),2,200000)) AS Graders
+		Using cmdPackrunList As DbCommand = CreateCommand(mDb, mDbTransaction, Nothing, "SELECT DISTINCT dbo.Pallet.PalletId, dbo.Packrun.PackrunCode, dbo.PackrunType.PackrunTypeDescription, dbo.Facility.FacilityDescription, dbo.Supplier.SupplierDescription, dbo.Packrun.StartDateTime,
+dbo.PackrunStatus.PackrunStatusDescription, (SELECT SUBSTRING((SELECT ',' + grd.GraderDescription FROM dbo.Grader as grd INNER JOIN dbo.PackrunToGrader AS ptg ON ptg.GraderId = grd.GraderId WHERE ptg.PackrunId = dbo.Packrun.PackrunId FOR XML PATH('')),2,200000)) AS Graders
 FROM dbo.Pallet INNER JOIN
 dbo.Packrun ON dbo.Pallet.TippedPackrunId = dbo.Packrun.PackrunId INNER JOIN
 dbo.PackrunType ON dbo.Packrun.PackrunTypeID = dbo.PackrunType.PackrunTypeID INNER JOIN

@@ -256,10 +256,10 @@ Partial Public Class Pallet
 
     ''' <summary>
     ''' Sums Weight over every pack on this pallet, using this object's ID, not a parameter. The
-    ''' total is read as Int32, so the returned Decimal is always a whole number.
+    ''' total is read as Decimal, so fractional weights are kept.
     ''' </summary>
     Public Function GetPackWeight() As Decimal
-        Dim palletWeight As Int32
+        Dim palletWeight As Decimal
         Dim sqlStatement As String
 
         sqlStatement = "SELECT SUM(Weight) AS Expr1 FROM Pack WHERE PalletId = @PalletId"
@@ -269,7 +269,7 @@ Partial Public Class Pallet
                 'add parameters
                 .AddInParameter(dbCommand, "PalletId", DbType.Int32, CType(ID, Int32))
                 ' SUM over no packs gives NULL. 0 is passed as the fallback for that case.
-                palletWeight = Torvovia.Core.Data.ExecuteScalar(Of Int32)(mSysArgs, mDbTransaction, dbCommand, 0)
+                palletWeight = Torvovia.Core.Data.ExecuteScalar(Of Decimal)(mSysArgs, mDbTransaction, dbCommand, 0D)
                 Return palletWeight
             Catch ex As Exception
                 Throw ex
@@ -723,13 +723,16 @@ WHERE (Pallet.PalletId IN ({0}))", String.Join(",", palletIds))
             dataTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, cmd)
         End Using
 
-        ' Only the first grouped row is read. No row comes back when no pallet matches the filter,
-        ' and that case returns False.
+        ' Every grouped row is read, and True is returned when any one is held. No row comes back
+        ' when no pallet matches the filter, and that case returns False.
         If dataTable.Rows.Count > 0 Then
-            Dim palletHold As Boolean = (RadExtensions.NzInt(dataTable.Rows(0), "PalletHold") = 1 AndAlso RadExtensions.NzInt(dataTable.Rows(0), "HoldType") = 1)
-            Dim sourcePalletHold As Boolean = (RadExtensions.NzInt(dataTable.Rows(0), "SourcePalletHold") = 1 AndAlso RadExtensions.NzInt(dataTable.Rows(0), "SourceHoldType") = 1)
-            ' The pallet's own hold wins. Otherwise the source pallet's hold decides.
-            Return If(palletHold, True, sourcePalletHold)
+            For Each row As DataRow In dataTable.Rows
+                Dim palletHold As Boolean = (RadExtensions.NzInt(row, "PalletHold") = 1 AndAlso RadExtensions.NzInt(row, "HoldType") = 1)
+                Dim sourcePalletHold As Boolean = (RadExtensions.NzInt(row, "SourcePalletHold") = 1 AndAlso RadExtensions.NzInt(row, "SourceHoldType") = 1)
+                ' The pallet's own hold wins. Otherwise the source pallet's hold decides.
+                If If(palletHold, True, sourcePalletHold) Then Return True
+            Next
+            Return False
         Else
             Return False
         End If

@@ -365,17 +365,23 @@ Partial Public Class Pallet
         Dim palletIds = palletList.ListAsDataTable(fa).
             AsEnumerable().Select(Function(dr) dr.NzInt("PalletId")).Distinct()
 
-        For Each palletId As Integer In palletIds
-            Dim openRes = Me.OpenRecord(palletId)
-            If (openRes.Result <> IMethodResult.MethodResultStatus.Success) Then
-                Return openRes
-            End If
+        Dim prevTran As DbTransaction = Me.mDbTransaction
+        Me.SetDbTransaction(tran)
+        Try
+            For Each palletId As Integer In palletIds
+                Dim openRes = Me.OpenRecord(palletId)
+                If (openRes.Result <> IMethodResult.MethodResultStatus.Success) Then
+                    Return openRes
+                End If
 
-            Dim pMarketRes = Me.CalculatePalletMarkets(Me.mSysArgs, tran)
-            If pMarketRes.Result <> IMethodResult.MethodResultStatus.Success Then
-                Return pMarketRes
-            End If
-        Next
+                Dim pMarketRes = Me.CalculatePalletMarkets(Me.mSysArgs, tran)
+                If pMarketRes.Result <> IMethodResult.MethodResultStatus.Success Then
+                    Return pMarketRes
+                End If
+            Next
+        Finally
+            Me.SetDbTransaction(prevTran)
+        End Try
 
         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
@@ -598,6 +604,10 @@ Partial Public Class Pallet
                 success = validator.AllocatePallet(CInt(currentPallet.ID))
                 LogAutoTransferMessage(currentPallet.LookupField & " AllocatePallet",
                                 success, MethodBase.GetCurrentMethod.Name)
+                If Not success Then
+                    errMsg = "Could not allocate pallet " & currentPallet.LookupField & ". " & errMsg
+                    Return New MethodResult(IMethodResult.MethodResultStatus.Abort, errMsg)
+                End If
             Next
 
             Me.loggingDispatch = True
@@ -653,14 +663,13 @@ Partial Public Class Pallet
                                                   destinationFacilityCode As String,
                                                   pallets As IEnumerable(Of Pallet)) As IMethodResult
 
-        ' The cache is started before the transaction, so CacheDrop in the Catch covers everything
-        ' this call adds.
-        Me.mSysArgs.ObjectEvents.CacheStart()
-
+        ' The cache is started inside the Try, before the inner call, so CacheDrop in the Catch
+        ' covers everything this call adds.
         Using conn As DbConnection = Me.mSysArgs.Db.CreateConnection
             conn.Open()
             Using trans As DbTransaction = conn.BeginTransaction
                 Try
+                    Me.mSysArgs.ObjectEvents.CacheStart()
                     Dim transManRes = TransferToDestinationFacility(errMsg,
                                                                     receiptTypeId,
                                                                     sourceFacilityId,

@@ -273,6 +273,7 @@ Partial Public Class Pallet
                     Catch ex As Exception
                         ' Any failure in an attempt waits 500 ms and retries on a new
                         ' transaction. This allows up to 1000 attempts per pallet.
+                        mdbTransaction2.Dispose()
                         System.Threading.Thread.Sleep(500)
                         mdbTransaction2 = con2.BeginTransaction(IsolationLevel.RepeatableRead)
                     End Try
@@ -346,6 +347,7 @@ Partial Public Class Pallet
                     MyDbTransaction.Rollback()
                 End If
             End If
+            mSysArgs.ObjectEvents.CacheDrop()
             errmsg = aex.Message
             Return False
         Catch ex As Exception
@@ -358,6 +360,9 @@ Partial Public Class Pallet
             errmsg = ex.Message
             Return False
         Finally
+            If con2 IsNot Nothing Then
+                con2.Close()
+            End If
             If con IsNot Nothing Then
                 If IsOwnTransaction Then
                     con.Close()
@@ -538,25 +543,30 @@ Partial Public Class Pallet
                             Throw New Exception(iMr.ErrorMessage)
                         End If
 
+                        Dim requestedPacks As Integer = numberOfPacks
+                        Dim blankPackTotal As Integer = 0
                         For Each hOfP In scannedPacks.AsEnumerable.GroupBy(Function(row) row.NzInt("PickerId"))
                             packNumbers = (From row In hOfP Select row.NzStr("PackNumber")).ToList
                             ' A blank first pack number makes the whole group unnumbered. The
                             ' group's row count becomes the pack quantity and an empty list is
-                            ' passed on. numberOfPacks is overwritten per group, and its last
-                            ' value reaches UnitQuantity below.
+                            ' passed on. The unnumbered groups' counts are summed, and that
+                            ' total reaches UnitQuantity below.
+                            Dim groupPacks As Integer = requestedPacks
                             If packNumbers.Count > 0 AndAlso packNumbers(0) = "" Then
-                                numberOfPacks = packNumbers.Count
+                                groupPacks = packNumbers.Count
+                                blankPackTotal += groupPacks
                                 packNumbers = New List(Of String)
                             End If
                             ' The picker is taken from the group's first row, which is the
                             ' same for every row in the group.
-                            If Not (receiptPack.CreateReceiptedPacks(harvestEvent.PlantingId, batchId, harvestEvent.ProductId, receipt.ReceiptedDate, receipt.DestinationFacilityId, errMsg, packNumbers, numberOfPacks, packWeight, pickRateId, receipt.ReceiptedDate, hOfP.ElementAtOrDefault(0).NzInt("PickerId"), PackStatus.PackStatusIndex.Instore, mdbtransaction, False, receipt.HarvestDate, False, Nothing, deviceName)) Then
+                            If Not (receiptPack.CreateReceiptedPacks(harvestEvent.PlantingId, batchId, harvestEvent.ProductId, receipt.ReceiptedDate, receipt.DestinationFacilityId, errMsg, packNumbers, groupPacks, packWeight, pickRateId, receipt.ReceiptedDate, hOfP.ElementAtOrDefault(0).NzInt("PickerId"), PackStatus.PackStatusIndex.Instore, mdbtransaction, False, receipt.HarvestDate, False, Nothing, deviceName)) Then
                                 Throw New Exception(errMsg)
                             End If
                             If Not (MovePacksToPallet(palletNumber, packNumbers, errMsg, mdbtransaction, Nothing, False, False, TransTypeIndex.PackToPallet, False, True, False, False, False, False, False, False, deviceName, False)) Then
                                 Throw New Exception(errMsg)
                             End If
                         Next
+                        If blankPackTotal > 0 Then numberOfPacks = blankPackTotal
                     Else 'Scenario: Just create a Palletised bin from an empty receipt
                         ' Now receipt the pack directly into the bin
                         packNumbers = New List(Of String)

@@ -1008,11 +1008,12 @@ Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
     ' message at once.
     Dim errs As New List(Of IValidateRecordResult)
     'gebruikerscode begin
-    If Me.PaymentRunId = 0 Then errs.Add(New ValidateRecordResult(PaymentAccountPayment.DISPLAY_FIELDNAME, "Payment Run must be specified."))
+    ' Internal payments are saved with run and type -1 (PaymentCreator.GetInternalPaymentAccountPayment).
+    If Me.PaymentRunId = 0 OrElse (Me.PaymentRunId < 0 AndAlso Not Me.IsInternal) Then errs.Add(New ValidateRecordResult(PaymentAccountPayment.DISPLAY_FIELDNAME, "Payment Run must be specified."))
     If Me.PaymentDate = Torvovia.Interfaces.Constants.EmptyDateValue Then errs.Add(New ValidateRecordResult("PaymentDate", "Payment Date must be specified."))
-    If Me.PaymentTypeId = 0 Then errs.Add(New ValidateRecordResult("PaymentTypeId", "Payment Type must be specified."))
-    If Me.PaymentGroupId = 0 Then errs.Add(New ValidateRecordResult("PaymentGroupId", "Payment Group must be specified."))
-    If Me.PaymentStatusId = 0 Then errs.Add(New ValidateRecordResult("PaymentStatusId", "Payment Status must be specified."))
+    If Me.PaymentTypeId = 0 OrElse (Me.PaymentTypeId < 0 AndAlso Not Me.IsInternal) Then errs.Add(New ValidateRecordResult("PaymentTypeId", "Payment Type must be specified."))
+    If Me.PaymentGroupId <= 0 Then errs.Add(New ValidateRecordResult("PaymentGroupId", "Payment Group must be specified."))
+    If Me.PaymentStatusId <= 0 Then errs.Add(New ValidateRecordResult("PaymentStatusId", "Payment Status must be specified."))
 
     Return errs
 End Function
@@ -1534,13 +1535,13 @@ Public Overrides Function FetchList(ByVal filterArgs As IFilterArguments, ByVal 
             Throw New NotImplementedException("filterArgs.OptionalStringArgument not supported.")
     End Select
     whereSql = Torvovia.Core.Data.CreateWhereFromArrayList(filterArgs)
-    ' IsInternal = 0 is always added, so internal records never appear here whatever the
-    ' caller filters. Only an empty clause gets its own WHERE; a non-empty one is extended
-    ' with AND.
+    ' IsInternal = 0 and IsSnapshot = 0 are always added, so internal and snapshot records
+    ' never appear here whatever the caller filters. Only an empty clause gets its own WHERE;
+    ' a non-empty one is extended with AND.
     If whereSql.Length = 0 Then
-        whereSql = "WHERE PaymentAccountPayment.IsInternal = 0"
+        whereSql = "WHERE PaymentAccountPayment.IsInternal = 0 AND PaymentAccountPayment.IsSnapshot = 0"
     Else
-        whereSql &= " AND PaymentAccountPayment.IsInternal = 0"
+        whereSql &= " AND PaymentAccountPayment.IsInternal = 0 AND PaymentAccountPayment.IsSnapshot = 0"
     End If
     Return MyBase.FetchList(filterArgs, listFields, whereSql, orderBySql, listSourceSql)
 End Function

@@ -1557,7 +1557,7 @@ Public Class PaymentPoolDataFactory
                     subPoolIds.Add(New SubPoolGrouping("ProductGroupId",
                                                        (From row As DataRow In subPoolData Select row.NzInt("ProductGroupId")).Distinct.ToList))
 
-                ElseIf paramGroup = PaymentPoolPivotOption.PaymentPoolPivotOptionIndex.Packrun Then
+                ElseIf paramGroup = PaymentPoolPivotOption.PaymentPoolPivotOptionIndex.Packrun.ToString Then
                     subPoolIds.Add(New SubPoolGrouping("PackrunId",
                                                        (From row As DataRow In subPoolData Select row.NzInt("PackrunId")).Distinct.ToList))
                 End If
@@ -1733,7 +1733,7 @@ Public Class PaymentPoolDataFactory
             End If
 
             If costGrouping.IsSharedAcrossPool Then
-                If poolByEntirePool Then
+                If poolByEntirePool AndAlso (subPoolKgs <> 0) Then
                     ' The entire-pool average is the filtered cost total over the kilos of every
                     ' row in the sub-pool. ApplySubPooling multiplies it by each row's Kgs on this
                     ' pass.

@@ -861,14 +861,15 @@ Public Class PaymentPoolHandlingUnitCost
 
   Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
     Dim errors As New List(Of IValidateRecordResult)
-    ' A foreign key of 0 is rejected.
-    If PaymentPoolId = 0 Then
+    ' A foreign key of 0 or less, including the -1 column default, is rejected. Cost types
+    ' reject only 0 and -1, as the negative system cost types (-3 to -5) are in the pick list.
+    If PaymentPoolId <= 0 Then
       errors.Add(New ValidateRecordResult("PaymentPoolId", "Payment Pool must be specified."))
     End If
-    If HandlingUnitId = 0 Then
+    If HandlingUnitId <= 0 Then
       errors.Add(New ValidateRecordResult("HandlingUnitId", "Handling Unit must be specified."))
     End If
-    If CostTypeId = 0 Then
+    If CostTypeId = 0 OrElse CostTypeId = -1 Then
       errors.Add(New ValidateRecordResult("CostTypeId", "Cost Type must be specified."))
     End If
     ' Only zero is rejected, so negative rates pass validation.

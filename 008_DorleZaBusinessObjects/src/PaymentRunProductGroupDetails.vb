@@ -680,7 +680,7 @@ Public Class PaymentRunProductGroupDetails
         If PaymentRunId = 0 Then
             errors.Add(New ValidateRecordResult("PaymentRunID", "Payment Run must be specified."))
         End If
-        If ProductGroupId = 0 Then
+        If ProductGroupId = 0 OrElse ProductGroupId = -1 Then
             errors.Add(New ValidateRecordResult("ProductGroupID", "Product Group must be specified."))
         End If
         If Me.SalesModifier = 0 Then

@@ -844,7 +844,7 @@ Public Class PendingPurchaseOrderLines  ' zalberex(1105)
             .ClearFilterParameters()
             .ProductCode("=") = Me.ProductCode
             .OrderId("=") = Me.OrderId
-            .LineNumber("<>") = Me.LineNumber
+            .LineNumber("=") = Me.LineNumber
             .Id("<>") = Me.ID
             If Me.RecordCount(filterArgs) > 0 Then
                 errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "A record with this LineNumber and Product Code already exists for this order.  Note: Check for any deleted record(s) which may conflict and reactivate if necessary."))

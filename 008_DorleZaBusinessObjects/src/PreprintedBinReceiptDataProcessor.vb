@@ -108,7 +108,7 @@ Public Class PreprintedBinReceiptDataProcessor
                             staging.OfflineReceiptSyncStatusId = 3
                             staging.SaveRecord()
                         Else
-                            staging.OfflineReceiptSyncStatusId = 2
+                            If staging.OfflineReceiptSyncStatusId <> 3 Then staging.OfflineReceiptSyncStatusId = 2
                             staging.SaveRecord()
                         End If
                     End If
@@ -252,7 +252,7 @@ Public Class PreprintedBinReceiptDataProcessor
         'get all the pack data for these bins from the sync data set
         pallets = binsDt.AsEnumerable.Select(Function(row) row.nzStr("PalletNumber")).ToList
 
-        Dim cs = syncDataSet.Tables("Pack").AsEnumerable.Where(Function(row) pallets.Contains(row.nzStr("PalletNumber")))
+        Dim cs = If(syncDataSet.Tables.Contains("Pack"), syncDataSet.Tables("Pack").AsEnumerable.Where(Function(row) pallets.Contains(row.nzStr("PalletNumber"))), Nothing)
         If cs IsNot Nothing AndAlso cs.Count > 0 Then
             packsDt = cs.CopyToDataTable
         Else
@@ -298,7 +298,7 @@ Public Class PreprintedBinReceiptDataProcessor
             Dim receiptId As Integer
             Dim receiptNumber = receiptDt.Rows(0).nzStr("Number")
             Dim supplierId = receiptDt.Rows(0).nzInt("SupplierId")
-            Dim facilityId As Integer = receiptDt.Rows(0).nzStr("FacilityId")
+            Dim facilityId As Integer = receiptDt.Rows(0).nzInt("FacilityId")
             Dim externalLoadNumber = receiptDt.Rows(0).nzStr("ExternalLoadNumber")
             Dim transportCompanyId = receiptDt.Rows(0).nzInt("TransportCompanyId")
             Dim intendedRunTypeId = receiptDt.Rows(0).nzInt("IntendedRunTypeId")
@@ -580,7 +580,7 @@ Public Class PreprintedBinReceiptDataProcessor
             returnData = inwardsReceipt.LoadBinDetail(receiptId, scannedBinNumber)
         Catch ex As Exception
             errMsg = ex.Message
-            Return "False"
+            returnData = Nothing
         End Try
 
         Return "True"

@@ -265,7 +265,7 @@ Partial Public Class Product
 
 
     Dim db As Microsoft.Practices.EnterpriseLibrary.Data.Database = CType(mSysArgs, SystemArguments).Db
-    Dim command As System.Data.Common.DbCommand
+    Dim command As System.Data.Common.DbCommand = Nothing
 
     Dim dt As DataTable
 
@@ -285,6 +285,8 @@ Partial Public Class Product
       dt = ExecuteDataTable(mSysArgs, mDbTransaction, command)
     Catch ex As Exception
       Throw ex
+    Finally
+      If command IsNot Nothing Then command.Dispose()
     End Try
 
     'Next: get the product data for pallet types which do count units at individual pallet level.
@@ -661,7 +663,7 @@ Partial Public Class Product
   Private Function GetCustomerWhereClause(customerParam As IFilterParameter) As String
     If Not customerParam Is Nothing Then
       ' CInt on FieldValue means the customer value must convert to an integer, or this throws.
-      Return String.Format(" (NOT EXISTS (SELECT ProductToCustomerId FROM ProductToCustomer WHERE ProductToCustomer.ProductId = Product.ProductId) OR EXISTS (SELECT ProductToCustomerId FROM ProductToCustomer WHERE ProductToCustomer.CustomerId = {0}))", CInt(customerParam.FieldValue)) 'Valid products for customer or all customers
+      Return String.Format(" (NOT EXISTS (SELECT ProductToCustomerId FROM ProductToCustomer WHERE ProductToCustomer.ProductId = Product.ProductId) OR EXISTS (SELECT ProductToCustomerId FROM ProductToCustomer WHERE ProductToCustomer.ProductId = Product.ProductId AND ProductToCustomer.CustomerId = {0}))", CInt(customerParam.FieldValue)) 'Valid products for customer or all customers
     Else : Return String.Empty
     End If
   End Function

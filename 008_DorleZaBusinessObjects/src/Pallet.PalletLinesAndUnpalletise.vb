@@ -48,6 +48,7 @@ Partial Public Class Pallet
 
         Catch ex As Exception
             mSysArgs.ShowErr(Me, ex)
+            Return New MethodResult(ex)
         Finally
             If DbTransaction Is Nothing Then
                 myConnection.Close()
@@ -194,6 +195,7 @@ Partial Public Class Pallet
                                                  unpalletising As Boolean,
                                                  emptyPallet As Boolean,
                                                  trans As Common.DbTransaction) As IMethodResult
+        Dim myConnection As Common.DbConnection = Nothing
         Try
             Dim appReg = Registry.AppReg(mSysArgs, trans)
 
@@ -215,7 +217,7 @@ Partial Public Class Pallet
             Dim nSD As String = ""
 
             If isTran Then
-                Dim myConnection As Common.DbConnection = SysArgs.Db.CreateConnection()
+                myConnection = SysArgs.Db.CreateConnection()
                 myConnection.Open()
                 trans = myConnection.BeginTransaction
             End If
@@ -236,10 +238,18 @@ Partial Public Class Pallet
                 Throw New Exception(usedInventory.ErrorMessage)
             End If
 
+            If isTran Then
+                trans.Commit()
+            End If
+
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 
         Catch xUR As Exception
             Return New MethodResult(IMethodResult.MethodResultStatus.DbError, xUR.Message)
+        Finally
+            If Not myConnection Is Nothing Then
+                myConnection.Close()
+            End If
         End Try
 
     End Function
@@ -264,7 +274,7 @@ Partial Public Class Pallet
         ''
 
         Dim callerOwnsTrans As Boolean
-        Dim myConnection As Common.DbConnection
+        Dim myConnection As Common.DbConnection = Nothing
         Dim result As IMethodResult
         Dim transHead As TransHeader
         Dim lstRecs As New List(Of Pack)
@@ -432,6 +442,10 @@ Partial Public Class Pallet
             End If
             errmsg = ex.Message
             Return False
+        Finally
+            If Not myConnection Is Nothing Then
+                myConnection.Close()
+            End If
         End Try
 
     End Function
@@ -446,7 +460,7 @@ Partial Public Class Pallet
         ''                     unpalletise is not allowed if Registry.AppReg.PreventPalletisationOnCompletedPackruns and packJob.Packrun.. is IsCompleted (2)
         ''
         Dim callerOwnsTrans As Boolean
-        Dim myConnection As Common.DbConnection
+        Dim myConnection As Common.DbConnection = Nothing
         Dim result As IMethodResult
         Dim tranMgr As TransactionManager
         Dim transPackRemoved As Boolean
@@ -456,9 +470,9 @@ Partial Public Class Pallet
         Try
 
             If Not myDbTransaction Is Nothing Then
-                mSysArgs.ObjectEvents.CacheStart()
                 callerOwnsTrans = True
             Else
+                mSysArgs.ObjectEvents.CacheStart()
                 myConnection = mSysArgs.Db.CreateConnection()
                 myConnection.Open()
                 myDbTransaction = myConnection.BeginTransaction
@@ -603,6 +617,10 @@ Partial Public Class Pallet
             End If
             errmsg = ex.Message
             Return False
+        Finally
+            If Not myConnection Is Nothing Then
+                myConnection.Close()
+            End If
         End Try
 
     End Function

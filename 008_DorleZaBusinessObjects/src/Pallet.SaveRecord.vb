@@ -240,6 +240,7 @@ Partial Public Class Pallet
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim checkedId As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .Id("=") = checkedId
 
 
                         If Not RecordExists(PalletFilterArguments) Then

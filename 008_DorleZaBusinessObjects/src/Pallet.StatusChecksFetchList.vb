@@ -255,6 +255,8 @@ PackJob.PackJobId
         ' Empty pallets are hidden by counting their packs in a correlated subquery, which keeps
         ' this filter separate from the grouped outer query.
         sqlWhere &= "(Select COUNT(dbo.Pack.PackID) As Expr1 FROM dbo.Pallet As Pal_1 LEFT OUTER JOIN dbo.Pack On Pal_1.PalletId = dbo.Pack.PalletID WHERE (Pal_1.PalletId = dbo.Pallet.PalletId)) > 0"
+      Else
+        sqlWhere &= "1 = 1"
       End If
       If args.ShowInwardsProduct = False Then
         sqlWhere &= " And dbo.Product.InwardsProduct = CAST(0 As BIT)"

@@ -1383,10 +1383,6 @@ Public Class PalletCardFormat
           errorList.Add(New ValidateRecordResult("PalletCardTypeId", "Pallet Card Type must be specified."))
         End If
 
-        If CustomPalletCardReportFormatId = 0 Then
-          errorList.Add(New ValidateRecordResult("CustomPalletCardReportFormatId", "Custom Pallet Card Report Format must be specified."))
-        End If
-
         If FixedLabelTemplateId = 0 Then
             errorList.Add(New ValidateRecordResult("FixedLabelTemplateId", "Fixed Label Template must be specified."))
         End If

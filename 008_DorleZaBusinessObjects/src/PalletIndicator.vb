@@ -553,6 +553,7 @@ Public Class PalletIndicator
                         Dim itemId As Integer = checkedValues(i)
                         ' /// assign search parameters
                         .ClearFilterParameters()
+                        .Id = itemId
 
                         If Not RecordExists(filterArgs) Then
                             AddNew()

@@ -1062,6 +1062,7 @@ Imports DorleZa.Interfaces
                         value = CInt(checkedValues(n))
 
                         .ClearFilterParameters()
+                        .Id("=") = value
                         '
                         ' Is the item in the list box ie is this a new link
                         '	or is this a link that exists already (the item in the list box was not checked
@@ -2796,10 +2797,12 @@ Imports DorleZa.Interfaces
 
         Dim errors As New List(Of Torvovia.Interfaces.IValidateRecordResult)
 
-        If PalletId = 0 Then
+        ' Only the unset values 0 and -1 are refused. The waste pallet (-2, the registry's
+        ' WastePalletId) is a real pallet, and its packs roll up into lines like any other's.
+        If PalletId = 0 OrElse PalletId = -1 Then
             errors.Add(New Torvovia.Core.ValidateRecordResult(FieldNames.PalletId, "Pallet must be specified."))
         End If
-        If ProductId = 0 Then
+        If ProductId <= 0 Then
             errors.Add(New Torvovia.Core.ValidateRecordResult(FieldNames.ProductId, "Product must be specified."))
         End If
         If BatchId = 0 Then

@@ -913,7 +913,7 @@ Partial Public Class PalletLineStoredCost
                     End If
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' SQL exceptions with this error code go through the foreign-key message
+                    ' SQL exceptions with this error number go through the foreign-key message
                     ' builder. All other exceptions report the raw message.
                     If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)

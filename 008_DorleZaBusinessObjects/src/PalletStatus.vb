@@ -590,6 +590,7 @@ Partial Public Class PalletStatus
             For idx As Integer = 0 To checkedValues.Length - 1
                 checkedValue = CInt(checkedValues(idx))
                 .ClearFilterParameters()
+                .Id = checkedValue
 
 
                 If Not RecordExists(datObjects) Then

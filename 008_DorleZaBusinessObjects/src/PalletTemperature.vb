@@ -469,7 +469,8 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim unCheckedKey As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
-                        .Id = unCheckedKey
+                        .PalletId = parentKey
+                        .TemperatureTypeId = unCheckedKey
                         If RecordExists(CType(fArgs, IFilterArguments)) Then
                             EnforceDelete = True
                             Dim deleteResult As IMethodResult = DeleteRecordsByFilterArguments(fArgs, False, True)
@@ -565,7 +566,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         Dim errors As New List(Of IValidateRecordResult)
-        If PalletId = 0 Then
+        If PalletId = 0 OrElse PalletId = -1 Then
             errors.Add(New ValidateRecordResult("PalletId", "Pallet must be specified."))
         End If
         If TemperatureTypeId = 0 Then

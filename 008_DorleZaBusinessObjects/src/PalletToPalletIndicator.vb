@@ -628,8 +628,9 @@ Imports System.Text
 #Region "ValidateRecord"
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         Dim errors As New List(Of IValidateRecordResult)
-        ' Zero means not chosen. Both keys must be set before any database check runs.
-        If PalletId = 0 Then
+        ' Zero, or the -1 default, means not chosen. The waste pallet (-2, the registry's
+        ' WastePalletId) is a real pallet. Both keys must be set before any database check runs.
+        If PalletId = 0 OrElse PalletId = -1 Then
             errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Pallet must be specified."))
         End If
         If PalletIndicatorId = 0 Then
@@ -1554,8 +1555,10 @@ Imports System.Text
             cmd.CommandType = System.Data.CommandType.StoredProcedure
             cmd.ExecuteNonQuery()
         Catch ex As Exception
-            ' Exceptions from the procedure are reported through ShowErr and are not rethrown.
+            ' Exceptions from the procedure are reported through ShowErr and returned as an
+            ' error result instead of being rethrown.
             mSysArgs.ShowErr(Me, ex)
+            Return New MethodResult("Error calculating pallet indicators", ex)
         Finally
             If DbTransaction Is Nothing Then
                 conn.Close()

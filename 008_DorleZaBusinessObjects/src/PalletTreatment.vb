@@ -547,8 +547,12 @@ Public Class PalletTreatment
                         Dim checkedKey As Integer = CType(checkedValues(iIndex), Integer)
 
                         .ClearFilterParameters()
+                        .PalletId("=") = parentKey
+                        .PalletTreatmentTypeId("=") = checkedKey
                         If Not Me.RecordExists(filterArgs) Then
                             Me.AddNew()
+                            Me.PalletId = parentKey
+                            Me.PalletTreatmentTypeId = checkedKey
                             res = SaveRecord(False)
                             If res.Result <> IMethodResult.MethodResultStatus.Success Then
                                 Return res
@@ -560,7 +564,8 @@ Public Class PalletTreatment
                         Dim unCheckedKey As Integer = CType(unCheckedValues(iIndex), Integer)
 
                         .ClearFilterParameters()
-                        .Id("=") = unCheckedKey
+                        .PalletId("=") = parentKey
+                        .PalletTreatmentTypeId("=") = unCheckedKey
                         If Me.RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             res = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -813,7 +818,7 @@ Public Class PalletTreatment
                     End With
                 Catch ex As Exception
                     If TypeOf (ex) Is SqlException Then
-                        ' Only a SqlException with this error code is reported through
+                        ' Only a SqlException with this error number is reported through
                         ' CreateForeignKeyConstraintErrorMessage. Every other exception gets the
                         ' generic message below.
                         If CType(ex, SqlException).Number = 547 Then

@@ -846,7 +846,7 @@ Partial Public Class PaymentAccount
 
         If String.IsNullOrEmpty(PaymentAccountCode) Then errs.Add(New Torvovia.Core.ValidateRecordResult(FieldNames.PaymentAccountCode, "Code must be specified."))
         If String.IsNullOrEmpty(PaymentAccountDescription) Then errs.Add(New Torvovia.Core.ValidateRecordResult(FieldNames.PaymentAccountDescription, "Description must be specified."))
-        If Me.PaymentGroupId = 0 Then errs.Add(New Torvovia.Core.ValidateRecordResult(FieldNames.PaymentGroupId, "Payment Group must be specified."))
+        If Me.PaymentGroupId = 0 OrElse Me.PaymentGroupId = -1 Then errs.Add(New Torvovia.Core.ValidateRecordResult(FieldNames.PaymentGroupId, "Payment Group must be specified."))
 
         Return (errs)
     End Function

@@ -537,9 +537,13 @@ Public Class PaymentAccountOperationalCost
                     For counter As Integer = 0 To checkedValues.Length - 1
                         Dim copyFromTemplateId As Integer = CInt(checkedValues(counter))
                         .ClearFilterParameters()
+                        .PaymentAccountId() = imeParentId
+                        .SundryCostTypeId() = copyFromTemplateId
 
                         If Not RecordExists(strWhereClause) Then
                             AddNew()
+                            PaymentAccountId = imeParentId
+                            SundryCostTypeId = copyFromTemplateId
 
                             Dim rslt As IMethodResult = SaveRecord(False)
                             If rslt.Result <> IMethodResult.MethodResultStatus.Success Then
@@ -552,7 +556,8 @@ Public Class PaymentAccountOperationalCost
                     For counter As Integer = 0 To unCheckedValues.Length - 1
                         Dim removeId As Integer = CInt(unCheckedValues(counter))
                         .ClearFilterParameters()
-                        .Id = removeId
+                        .PaymentAccountId() = imeParentId
+                        .SundryCostTypeId() = removeId
                         If RecordExists(strWhereClause) Then
                             EnforceDelete = True
                             Dim rslt As IMethodResult = DeleteRecordsByFilterArguments(strWhereClause, False, True)
@@ -662,13 +667,12 @@ Public Class PaymentAccountOperationalCost
 
     Public Overrides Function ValidateRecord() As System.Collections.Generic.List(Of Torvovia.Interfaces.IValidateRecordResult)
         Dim errors As New System.Collections.Generic.List(Of Torvovia.Interfaces.IValidateRecordResult)
-        If PaymentAccountId = 0 Then
+        If PaymentAccountId <= 0 Then
             errors.Add(New ValidateRecordResult(PaymentAccountOperationalCost.DISPLAY_FIELDNAME, "Payment Account must be specified."))
         End If
         If SundryCostTypeId = 0 Then
             errors.Add(New ValidateRecordResult("SundryCostTypeId", "Operational Cost Type must be specified."))
-        End If
-        If SundryCostTypeId <= 0 Then
+        ElseIf SundryCostTypeId < 0 Then
             errors.Add(New ValidateRecordResult("SundryCostTypeId", "Operational Cost Type must be specified."))
         End If
         Return errors
@@ -797,7 +801,7 @@ Public Class PaymentAccountOperationalCost
                     End If
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' SqlExceptions carrying this error code are passed through
+                    ' SqlExceptions carrying this error number are passed through
                     ' CoreApplication's foreign-key message. Any other exception returns the
                     ' generic delete error.
                     If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then

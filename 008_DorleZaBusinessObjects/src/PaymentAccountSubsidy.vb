@@ -653,7 +653,10 @@ Public Class PaymentAccountSubsidy
 							.ChildObjectId = PaymentAccountId
 							.Total = Amount
 							.Comment = Comment
-							.SaveRecord()
+							methodRes = .SaveRecord()
+							If methodRes.Result <> IMethodResult.MethodResultStatus.Success Then
+								Return methodRes
+							End If
 						End With
 						' The parent's new ID has to be in the row before the command is built
 						' below, because SaveRecordDbCommandCreateAddParameters reads each
@@ -724,9 +727,13 @@ Public Class PaymentAccountSubsidy
 					For i As Integer = 0 To checkedValues.Length - 1
 						Dim value As Integer = CInt(checkedValues(i))
 						.ClearFilterParameters()
+						.PaymentAccountId = childId
+						.SubsidyId = value
 
 						If RecordExists(DirectCast(filterArgs, IFilterArguments)) = False Then
 							AddNew()
+							PaymentAccountId = childId
+							SubsidyId = value
 							methodRes = SaveRecord(False)
 							If methodRes.Result <> IMethodResult.MethodResultStatus.Success Then
 								Return methodRes
@@ -737,7 +744,8 @@ Public Class PaymentAccountSubsidy
 					For i As Integer = 0 To unCheckedValues.Length - 1
 						Dim value As Integer = CInt(unCheckedValues(i))
 						.ClearFilterParameters()
-						.Id = value
+						.PaymentAccountId = childId
+						.SubsidyId = value
 						If RecordExists(DirectCast(filterArgs, IFilterArguments)) Then
 							' EnforceDelete is set on this instance and never reset here. It
 							' stays True for later deletes made through this object, including
@@ -1841,14 +1849,14 @@ Public Class PaymentAccountSubsidy
 
 	''' <summary>
 	''' These checks need no database access and collect every error instead of stopping at the
-	''' first. The -1 default fails the supplier, module and planting checks.
+	''' first. The -1 default fails every key check.
 	''' </summary>
 	Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
 		Dim errors As New List(Of IValidateRecordResult)
-		If SubsidyId = 0 Then
+		If SubsidyId <= 0 Then
 			errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Subsidy must be specified."))
 		End If
-		If PaymentAccountId = 0 Then
+		If PaymentAccountId <= 0 Then
 			errors.Add(New ValidateRecordResult("PaymentAccountId", "Payment Account must be specified."))
 		End If
 		If SupplierId <= 0 Then

@@ -1100,7 +1100,7 @@ Public Property PaymentAdviceEmailed As Boolean
 			If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.sIsDeleted, value)
 			Return New MethodResult (IMethodResult.MethodResultStatus.Pass)
 		Catch ex As Exception
-			' A SqlException with this error code is reported through the shared foreign key
+			' A SqlException with this error number is reported through the shared foreign key
 			' message. Any other exception keeps its own text.
 			If TypeOf(ex) Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
 				Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
@@ -1178,7 +1178,7 @@ Public Property PaymentAdviceEmailed As Boolean
 			' Approvals are keyed by invoice type as well as invoice id. Approvals with the
 			' same id under other invoice types are left alone.
 			filterArgsApproval.InvoiceTypeIds("=") = New Integer() {11, 5}.ToList()  'Filter arguments values should always be consistent with other Filter Arguments.
-			filterArgsApproval.InvoiceId("=") = Me.ID
+			filterArgsApproval.InvoiceId("=") = CType(value, Integer)
 			Dim deleteApprovalResult as IMethodResult = childInvoiceApproval.BulkDeleteRecordsByFilterArguments(filterArgsApproval, Me.EnforceDelete)
 			If deleteApprovalResult.Result <> IMethodResult.MethodResultStatus.Pass Then Return deleteApprovalResult
  

@@ -1285,8 +1285,9 @@ Public Class PaymentPool
     If String.IsNullOrEmpty(PaymentPoolDescription) Then
       ValidationResults.Add(New ValidateRecordResult("PaymentPoolDescription", "Description must be specified."))
     End If
-    ' Nothing for an Integer compares as 0, so only a zero id fails this check.
-    If PaymentRunId = Nothing Then
+    ' Nothing for an Integer compares as 0. A zero id fails this check, as does -1, the column
+    ' default that means no run.
+    If PaymentRunId = Nothing OrElse PaymentRunId = -1 Then
       ValidationResults.Add(New ValidateRecordResult("PaymentRunId", "Payment Run must be specified."))
     End If
     If PaymentLevelId = Nothing Then

@@ -575,11 +575,11 @@ Imports DorleZa.Interfaces
 	Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
 		Dim errors As New List(Of IValidateRecordResult)
 
-		If PaymentPoolId = 0 Then
+		If PaymentPoolId <= 0 Then
 			errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Payment Pool must be specified."))
 		End If
 
-		If BrandId = 0 Then
+		If BrandId <= 0 Then
 			errors.Add(New ValidateRecordResult("BrandID", "Brand must be specified."))
 		End If
 

@@ -1843,8 +1843,8 @@ Imports Torvovia.Interfaces
 	Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
 		Dim mErrors As New List(Of IValidateRecordResult)
 
-		If Me.PaymentPoolId = 0 Then mErrors.Add(New ValidateRecordResult(PaymentPoolCost.DISPLAY_FIELDNAME, "Payment Pool must be specified."))
-		If Me.CostTypeId = 0 Then mErrors.Add(New ValidateRecordResult(PaymentPoolCost.FieldNames.CostTypeId, "Cost Type must be specified."))
+		If Me.PaymentPoolId = 0 OrElse Me.PaymentPoolId = -1 Then mErrors.Add(New ValidateRecordResult(PaymentPoolCost.DISPLAY_FIELDNAME, "Payment Pool must be specified."))
+		If Me.CostTypeId = 0 OrElse Me.CostTypeId = -1 Then mErrors.Add(New ValidateRecordResult(PaymentPoolCost.FieldNames.CostTypeId, "Cost Type must be specified."))
 		' Rate must be non-zero for any cost type id above -2, including the unset default of -1.
 		' Only ids of -2 or lower may keep a zero rate.
 		If Me.CostTypeId > -2 Then

@@ -587,7 +587,7 @@ Public Class PaymentPoolCostMode
             If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DELETE, value)
         Catch e As Exception
             If TypeOf e Is System.Data.SqlClient.SqlException Then
-                ' A SqlException with this error code is reported through
+                ' A SqlException with this error number is reported through
                 ' CreateForeignKeyConstraintErrorMessage. Every other exception, SQL or not, is
                 ' reported with its raw message below.
                 If CType(e, System.Data.SqlClient.SqlException).Number = 547 Then

@@ -585,14 +585,14 @@ Public Class PaymentPoolCustomer
 	End Sub
 
 	''' <summary>
-	''' Only 0 counts as unspecified here. The -1 column default from AddNew passes this check.
+	''' Both 0 and the -1 column default from AddNew count as unspecified here.
 	''' </summary>
 	Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
 		Dim errors As New List(Of IValidateRecordResult)
-		If Me.PaymentPoolId = 0 Then
+		If Me.PaymentPoolId = 0 OrElse Me.PaymentPoolId = -1 Then
 			errors.Add(New ValidateRecordResult(PaymentPoolCustomer.FieldNames.PaymentPoolId, "Payment Pool must be specified."))
 		End If
-		If Me.CustomerId = 0 Then
+		If Me.CustomerId = 0 OrElse Me.CustomerId = -1 Then
 			errors.Add(New ValidateRecordResult(PaymentPoolCustomer.FieldNames.CustomerId, "Customer must be specified."))
 		End If
 		Return errors

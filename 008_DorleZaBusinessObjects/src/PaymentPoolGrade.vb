@@ -533,10 +533,10 @@ Public Class PaymentPoolGrade
 
     Public Overrides Function ValidateRecord() As List(Of Torvovia.Interfaces.IValidateRecordResult)
         Dim errors As New List(Of Torvovia.Interfaces.IValidateRecordResult)
-        If PaymentPoolId = 0 Then
+        If PaymentPoolId = 0 OrElse PaymentPoolId = -1 Then
             errors.Add(New Torvovia.Core.ValidateRecordResult(PaymentPoolGrade.DISPLAY_FIELDNAME, "Payment Pool must be specified."))
         End If
-        If GradeId = 0 Then
+        If GradeId = 0 OrElse GradeId = -1 Then
             errors.Add(New Torvovia.Core.ValidateRecordResult("GradeId", "Grade must be specified."))
         End If
         Return errors

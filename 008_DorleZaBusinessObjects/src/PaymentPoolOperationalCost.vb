@@ -541,8 +541,12 @@ Public Class PaymentPoolOperationalCost
             For intCount As Integer = 0 To checkedValues.Length - 1
                 intValue = CInt(checkedValues(intCount))
                 .ClearFilterParameters()
+                .PaymentPoolId() = intUniqueParentId
+                .SundryCostTypeId() = intValue
                 If Not RecordExists(datFilterArgs) Then
                     AddNew()
+                    PaymentPoolId = intUniqueParentId
+                    SundryCostTypeId = intValue
                     Dim result As IMethodResult = SaveRecord(False)
                     If result.Result <> IMethodResult.MethodResultStatus.Successful Then
                         Return result
@@ -555,7 +559,8 @@ Public Class PaymentPoolOperationalCost
             For intCount As Integer = 0 To unCheckedValues.Length - 1
                 intUnCheckedValue = CInt(unCheckedValues(intCount))
                 .ClearFilterParameters()
-                .Id = intUnCheckedValue
+                .PaymentPoolId() = intUniqueParentId
+                .SundryCostTypeId() = intUnCheckedValue
                 If RecordExists(datFilterArgs) Then
                     ' EnforceDelete is set on this instance and is not reset afterwards, so later
                     ' deletes through the same instance are also enforced.
@@ -700,11 +705,11 @@ Public Class PaymentPoolOperationalCost
 
         Dim colErrors As New List(Of IValidateRecordResult)
 
-        ' Only exactly 0 is rejected here. The -1 column default is not caught by this check.
-        If PaymentPoolId = 0 Then
+        ' Both 0 and the -1 column default are rejected here.
+        If PaymentPoolId = 0 OrElse PaymentPoolId = -1 Then
             colErrors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Payment Pool must be specified."))
         End If
-        If SundryCostTypeId = 0 Then
+        If SundryCostTypeId = 0 OrElse SundryCostTypeId = -1 Then
             colErrors.Add(New ValidateRecordResult(FieldNames.SundryCostTypeId, "Sundry Cost Type must be specified."))
         End If
         ' Only an exact zero rate is rejected. A negative rate passes this check.

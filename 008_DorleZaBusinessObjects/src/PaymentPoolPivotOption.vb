@@ -386,6 +386,7 @@ Public Class PaymentPoolPivotOption
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim rowVal As Integer = checkedValues(i)
                         .ClearFilterParameters()
+                        .Id("=") = rowVal
 
                         If Not RecordExists(filterArgs) Then
                             AddNew()

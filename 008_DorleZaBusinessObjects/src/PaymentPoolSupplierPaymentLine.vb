@@ -915,6 +915,7 @@ Public Class PaymentPoolSupplierPaymentLine
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim childKey As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .Id = childKey
                         If Not RecordExists(filterArgs) Then
                             ' AddNew replaces this object's row on each pass, so any record it
                             ' held before the call is discarded.

@@ -1989,22 +1989,20 @@ Public Property PaymentRunNumber() As String
        Dim objPackRunProductRate As New PackrunProductRate(mSysArgs)
        Dim nLastProductGroupID As Integer = 0
        ' Rows come ordered by ProductGroupID from GetListOfProductsForPaymentRun. A missing rate
-       ' raises a warning only on a row whose group differs from the previous row's, so each
+       ' raises a warning only on a row whose group differs from the last group warned, so each
        ' group gets at most one warning.
        For Each MyRow As DataRow In GetListOfProductsForPaymentRun(CInt(ID)).Rows
            Try
                If objPackRunProductRate.OpenRecordByPackrunIdPaymentRunIdProductId(CInt(MyRow("PackrunID")), CInt(ID), CInt(MyRow("ProductID"))).Result <> IMethodResult.MethodResultStatus.Successful then
-                   ' Finally moves nLastProductGroupID on for every row, even when the rate
-                   ' lookup throws.
+                   ' nLastProductGroupID moves on only when a group gets its warning.
                    If nLastProductGroupID <> CInt(MyRow("ProductGroupID"))  then
                        Dim sMsg as String = string.Format("Not all products in Group {0} have a rate set. Average Calculation rate will be used", CType(MyRow("ProductGroupDescription"), String))
                        myWarning.AdddtPaymentRunWarningRow(CInt(PaymentRun.WarningType.ProductsWithNoRate), CInt(MyRow("ProductGroupID")), sMsg)
+                       nLastProductGroupID = CInt(MyRow("ProductGroupID"))
                    End If
                End If    
            Catch ex As Exception
                myWarning.AdddtPaymentRunWarningRow(CInt(PaymentRun.WarningType.Exception), 0, "Problem with Product Rates - " & ex.Message)
-           Finally 
-           	nLastProductGroupID = CInt(MyRow("ProductGroupID"))
            End Try
        Next
 
@@ -2257,7 +2255,9 @@ Public Property PaymentRunNumber() As String
        Catch ex As System.Exception
            ' Any failure above undoes all work done through MyDbTransaction, including the
            ' deletion of earlier payments.
-           MyDbTransaction.Rollback()
+           If MyDbTransaction IsNot Nothing Then
+               MyDbTransaction.Rollback()
+           End If
            errmsg = ex.Message
            return false
        Finally

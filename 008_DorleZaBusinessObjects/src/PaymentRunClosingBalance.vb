@@ -649,11 +649,12 @@ Public Class PaymentRunClosingBalance
 
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         Dim errors As New List(Of IValidateRecordResult)
-        ' An ID of 0 means the run or product was never chosen.
+        ' An ID of 0, or the ProductID column default of -1, means the run or product was
+        ' never chosen.
         If PaymentRunId = 0 Then
             errors.Add(New ValidateRecordResult("PaymentRunID", "Payment Run must be specified."))
         End If
-        If ProductId = 0 Then
+        If ProductId = 0 OrElse ProductId = -1 Then
             errors.Add(New ValidateRecordResult("ProductID", "Product must be specified."))
         End If
         ' Zero is accepted for both amounts; only negative values are rejected.

@@ -832,7 +832,7 @@ Public Class PaymentRunInternalSales
         Dim errors As New List(Of IValidateRecordResult)
 
         If PaymentRunId = 0 Then errors.Add(New ValidateRecordResult(FieldNames.PaymentRunId, "Payment Run must be specified."))
-        If ProductId = 0 Then errors.Add(New ValidateRecordResult(FieldNames.ProductId, "Product must be specified."))
+        If ProductId = 0 OrElse ProductId = -1 Then errors.Add(New ValidateRecordResult(FieldNames.ProductId, "Product must be specified."))
 
         Return errors
 

@@ -496,6 +496,7 @@ Public Class PaymentRunStatus
                         Dim checkedId As Integer = CInt(checkedValues(i))
                         'If the checked row does not exist proceed to add them.
                         .ClearFilterParameters()
+                        .Id = checkedId
                         If Not RecordExists(filterArgs) Then
                             AddNew()
                             Dim rslt As IMethodResult = SaveRecord(False)

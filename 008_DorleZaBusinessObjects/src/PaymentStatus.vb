@@ -820,6 +820,7 @@ Public Overrides Property ConcurTimeStamp() As Byte()
           For i As Integer = 0 To checkedValues.Length - 1
             Dim checkedId As Integer = CInt(checkedValues(i))
             .ClearFilterParameters()
+            .ID("=") = checkedId
             If Not RecordExists(filterArgs) Then
               ' add it to the list table as it does not already exist there
               Me.AddNew()

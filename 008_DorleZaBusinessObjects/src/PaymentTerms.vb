@@ -1011,7 +1011,7 @@ RadPropertyKey(TABLE_NAME,
 
                 Catch ex As Exception
 
-                    ' The SqlException matching this error code gets the foreign-key message; any
+                    ' The SqlException matching this error number gets the foreign-key message; any
                     ' other failure gets the generic message.
                     If TypeOf (ex) Is System.Data.SqlClient.SqlException AndAlso CType(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CreateForeignKeyConstraintErrorMessage(ex.Message), ex)

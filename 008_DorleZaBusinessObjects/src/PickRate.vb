@@ -1069,8 +1069,8 @@ Public Class PickRate
       ' separate entry.
       Dim mgrTransPack = New TransPack()
       For Each i As Integer In packIds
-        Dim p As New Pack
-        p.OpenRecord(i)
+        Dim p As New Pack(Me.mSysArgs, trans)
+        If p.OpenRecord(i).Result <> IMethodResult.MethodResultStatus.Successful Then Return False
         mgrTransPack = New TransPack()
         mgrTransPack.PackId = i
         mgrTransPack.LookupField = p.LookupField

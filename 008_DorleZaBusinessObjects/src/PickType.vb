@@ -395,6 +395,7 @@ Public Class PickType
             For i As Integer = 0 To checkedValues.Length - 1
                 Dim recId As Integer = checkedValues(i)
                 .ClearFilterParameters()
+                .Id = recId
                 If Me.RecordExists(args) = False Then
                     ' Add new checked record
                     Me.AddNew()

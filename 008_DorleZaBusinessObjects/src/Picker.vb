@@ -781,7 +781,7 @@ Public Class Picker
             validationResults.Add(New ValidateRecordResult("PayrollSeasonId", "Payroll Season must be specified."))
         End If
 
-        If PickerGroupId = 0 Then
+        If PickerGroupId <= 0 Then
             validationResults.Add(New ValidateRecordResult("PickerGroupId", "Group must be specified."))
         End If
 
@@ -894,7 +894,7 @@ Public Class Picker
 
                     Return New MethodResult(MethodResultStatus.Successful)
                 Catch ex As Exception
-                    ' Only this one SqlException error code is turned into the foreign-key
+                    ' Only the SQL Server constraint-conflict error number is turned into the foreign-key
                     ' constraint message. Every other exception is reported with its raw message.
                     If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
@@ -1663,7 +1663,8 @@ Public Class Picker
         For Each pickerId In pickerIds 'Pickercode
             ' This reloads Me with the picker's row, so the fields of any record open before the
             ' call are replaced. After the loop Me holds the last picker in the list.
-            Me.OpenRecord(pickerId)
+            Dim openResult As IMethodResult = Me.OpenRecord(pickerId)
+            If openResult.Result <> MethodResultStatus.Successful Then Throw New ApplicationException(openResult.ErrorMessage)
 
             Dim payrollCodeValue As String = PayrollCode  'Payroll code
             Dim baseString As String = currentPayrollSeasonCode & payrollCodeValue
@@ -1693,7 +1694,8 @@ Public Class Picker
             ' goes from 17 to 20, so the next call starts at 20 and no number is repeated. The
             ' numbers become permanent only when the save below succeeds.
             LastFieldPackNumber += numLabels
-            Me.SaveRecord()
+            Dim saveResult As IMethodResult = Me.SaveRecord()
+            If saveResult.Result <> MethodResultStatus.Successful Then Throw New ApplicationException(saveResult.ErrorMessage)
         Next
 
         Return result

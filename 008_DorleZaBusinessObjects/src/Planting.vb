@@ -3451,15 +3451,21 @@ WHERE
     ''' <returns>Resulting data of the operation</returns>
     ''' <remarks></remarks>
     Public Function MoveToNewTable(ByVal quantity As Int32, ByVal newTableId As Int32, plantingId As Int32, ByRef newPlantingId As Int32) As IMethodResult
-        ' Neither planting is opened in a transaction, so the two saves are independent. If saving
-        ' the target fails, the source keeps its reduced counts.
+        ' Both plantings are saved in one transaction owned by this method. If saving the target
+        ' fails, the source keeps its original counts.
         Dim myresult As IMethodResult = Nothing
+        Dim cn As System.Data.Common.DbConnection = Nothing
+        Dim objTrans As System.Data.Common.DbTransaction = Nothing
+        Dim committed As Boolean = False
 
         Try
 
-            Dim planTable As New PlantingTable(mSysArgs)
-            Dim plantingOld As New Planting(mSysArgs)
-            Dim plantingNew As New Planting(mSysArgs)
+            cn = mSysArgs.Db.CreateConnection
+            cn.Open()
+            objTrans = cn.BeginTransaction
+            Dim planTable As New PlantingTable(mSysArgs, objTrans)
+            Dim plantingOld As New Planting(mSysArgs, objTrans)
+            Dim plantingNew As New Planting(mSysArgs, objTrans)
 
 
             myresult = planTable.OpenRecord(newTableId)
@@ -3529,9 +3535,14 @@ WHERE
             ' newPlantingId is written even when the save fails. For a failed insert it is 0.
             newPlantingId = CInt(plantingNew.ID)
             If myresult.Result <> IMethodResult.MethodResultStatus.Success Then Return myresult
+            objTrans.Commit()
+            committed = True
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
             Return New MethodResult(ex)
+        Finally
+            If objTrans IsNot Nothing AndAlso Not committed Then objTrans.Rollback()
+            If cn IsNot Nothing Then cn.Close()
         End Try
 
     End Function
@@ -3719,6 +3730,8 @@ WHERE
         filterParameters.Add(New FilterParameter(Me.TableName, Planting.FieldNames.DeletedDate, DbType.DateTime, DeletedDate, ">="))
         filterParameters.Add(New FilterParameter("SupplierModule", "SupplierId", DbType.Int64, value, "="))
         filterParameters.Add(New FilterParameter("Produce", "ProduceId", DbType.Int64, objProduce.ID, "="))
+        ' Plantings of variety -1 ("None") serve any variety, as GetCurrentPlantingIdFromSupplierModuleIdHarvestDateProduceVariety matches them.
+        If objVariety IsNot Nothing Then filterParameters.Add(New FilterParameter(Me.TableName, Planting.FieldNames.VarietyId, DbType.Int64, New Object() {objVariety.ID, -1}, "="))
 
         selectSQL = "SELECT Planting.PlantingId AS ID, Planting.PlantingCode AS Code, SupplierModule.SupplierModuleDescription AS [Supplier Module], Produce.ProduceDescription AS Produce, Variety.VarietyDescription AS Variety FROM Planting LEFT OUTER JOIN SupplierModule ON Planting.SupplierModuleId = SupplierModule.SupplierModuleId LEFT OUTER JOIN Produce ON Planting.ProduceId = Produce.ProduceId LEFT OUTER JOIN Variety ON Planting.VarietyId = Variety.VarietyId"
 

@@ -702,7 +702,7 @@ Public Overrides Property ConcurTimeStamp As Byte()
 		Dim errors As New List(Of IValidateRecordResult)
 
 		If String.IsNullOrEmpty(PlantingTableCode) Then errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Code must be specified."))
-        If SupplierModuleId = 0 Then errors.Add(New ValidateRecordResult(FieldNames.SupplierModuleId, "Supplier Module must be specified."))
+        If SupplierModuleId <= 0 Then errors.Add(New ValidateRecordResult(FieldNames.SupplierModuleId, "Supplier Module must be specified."))
 		Return errors
 	End Function
 

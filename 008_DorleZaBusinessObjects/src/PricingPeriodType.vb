@@ -486,6 +486,7 @@ Public Class PricingPeriodType
             For i = 0 To checkedValues.Length - 1
                 childId = checkedValues(i)
                 .ClearFilterParameters()
+                .Id = childId
                 If Not RecordExists(arguments) Then
                     AddNew()
                     result = SaveRecord(False)

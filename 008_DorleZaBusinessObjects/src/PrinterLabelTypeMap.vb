@@ -580,8 +580,8 @@ Imports Torvovia.Core
 
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         Dim errors As New List(Of IValidateRecordResult)
-        ' Checks for 0 only. The unset default of -1 is not caught here.
-        If Me.LabelTypeId = 0 Then
+        ' Rejects 0 and the unset default of -1.
+        If Me.LabelTypeId = 0 OrElse Me.LabelTypeId = -1 Then
             errors.Add(New ValidateRecordResult(FieldNames.LabelTypeId, "Label Type must be specified."))
         End If
         If String.IsNullOrEmpty(Me.Printer) Then
@@ -705,7 +705,7 @@ Imports Torvovia.Core
                     End If
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' A SqlException with this error code is reported through the foreign-key
+                    ' A SqlException with this error number is reported through the foreign-key
                     ' message builder. Every other exception is reported with a generic delete
                     ' message.
                     If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
@@ -1145,7 +1145,7 @@ Imports Torvovia.Core
 
             column = New DataColumn("LabelTypeID", GetType(Integer))
             ' -1 is the marker the LabelType property uses to create a new LabelType instead of
-            ' opening one. It differs from the 0 that ValidateRecord rejects.
+            ' opening one. ValidateRecord rejects it, as it does 0.
             column.DefaultValue = -1
             .Columns.Add(column)
 

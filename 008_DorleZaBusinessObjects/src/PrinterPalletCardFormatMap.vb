@@ -746,7 +746,7 @@ Public Class PrinterPalletCardFormatMap
         If Not Me.IsTimeStampCurrent() Then
             errors.Add(New ValidateRecordResult(FieldNames.ConcurTimeStamp, ConcurrencyErrorMessage))
         End If
-        ' Duplicate check: any stored row with the same format, printer and user adds an error,
+        ' Duplicate check: any other stored row with the same format, printer and user adds an error,
         ' which is attached to the AppUserId field. It runs on a separate instance created without
         ' mDbTransaction.
         Dim filterArgs As New PrinterPalletCardFormatMap.FilterArguments
@@ -754,6 +754,7 @@ Public Class PrinterPalletCardFormatMap
             .PalletCardFormatId("=") = Me.PalletCardFormatId
             .PrinterId("=") = Me.PrinterId
             .AppUserId("=") = Me.AppUserId
+            .Id("<>") = CInt(Me.ID)
         End With
         Dim newObject As New PrinterPalletCardFormatMap(mSysArgs)
         If newObject.OpenRecordByFilterArguments(filterArgs).Result = IMethodResult.MethodResultStatus.Complete Then
@@ -845,7 +846,7 @@ Public Class PrinterPalletCardFormatMap
             If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.eOnDelete, value)
             Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
         Catch ex As Exception
-            ' A SqlException with this error code gets its message reworded by CoreApplication.
+            ' A SqlException with this error number gets its message reworded by CoreApplication.
             ' All other exceptions get the generic text below.
             If TypeOf ex Is SqlClient.SqlException Then
                 If CType(ex, SqlClient.SqlException).Number = 547 Then

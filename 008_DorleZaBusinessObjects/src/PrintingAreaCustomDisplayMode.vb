@@ -488,6 +488,7 @@ Public Class PrintingAreaCustomDisplayMode
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim ID As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .Id(Constants.EqualCondition) = ID
                         If (RecordExists(args) = False) Then
                             AddNew()
                             Dim r As IMethodResult = SaveRecord(False)
@@ -503,6 +504,7 @@ Public Class PrintingAreaCustomDisplayMode
                         If RecordExists(args) = True Then
                             MyBase.EnforceDelete = True
                             Dim r As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)
+                            MyBase.EnforceDelete = False
                             If (r.Result <> IMethodResult.MethodResultStatus.Succeed) Then
                                 Return (r)
                             End If

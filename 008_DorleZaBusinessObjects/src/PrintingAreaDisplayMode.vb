@@ -228,12 +228,12 @@ Public Class PrintingAreaDisplayMode
 
     ''' <summary>
     ''' Each read runs a new query through a PrintingStationArea that shares this object's
-    ''' transaction. CreatedDateTime is passed as the date argument.
+    ''' transaction. The current local time is passed as the date argument.
     ''' </summary>
     Public ReadOnly Property PrintingStationAreas As List(Of PrintingStationArea)
         Get
             Dim datPrintingStationArea As New PrintingStationArea(mSysArgs, mDbTransaction)
-            Return datPrintingStationArea.ListAsPrintingStationAreasByPrintingAreaDisplayModeId(ID, CreatedDateTime)
+            Return datPrintingStationArea.ListAsPrintingStationAreasByPrintingAreaDisplayModeId(ID, Date.Now)
         End Get
     End Property
 
@@ -461,6 +461,7 @@ Public Class PrintingAreaDisplayMode
                     If RecordExists(args) Then
                         EnforceDelete = True
                         Dim res As IMethodResult = DeleteRecordsByFilterArguments(args, False, True)
+                        EnforceDelete = False
                         If res.Result <> IMethodResult.MethodResultStatus.Successful Then
                             Return res
                         End If

@@ -701,7 +701,7 @@ Imports Torvovia.Interfaces
         Try
 
             'Create the CRUD command for updating the database
-            Dim saveCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
+            Using saveCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
 
             ' Zero rows affected means the update's WHERE matched nothing, normally because
             ' ConcurTimeStamp changed on the server. ReOpenRequired tells the caller to reload
@@ -725,6 +725,7 @@ Imports Torvovia.Interfaces
             If FieldNames.ConcurTimeStamp.Length > 0 Then
                 mDataRow.Item(FieldNames.ConcurTimeStamp) = mDb.GetParameterValue(saveCommand, "ConcurTimeStamp")
             End If
+            End Using
 
             'Save the audit record
             MyBase.SaveRecordAudit(eventType)
@@ -972,7 +973,7 @@ Imports Torvovia.Interfaces
 
     Public Overrides Function DeleteRecord(ByVal value As Object, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As IMethodResult
 
-        If value.Equals(0) Then
+        If CLng(value) = 0 Then
             Return New MethodResult(IMethodResult.MethodResultStatus.NotFound, "Unable to delete " & Me.ClassNameAsWords & " & record where ProcessQueueId has not been specified.")
         End If
 

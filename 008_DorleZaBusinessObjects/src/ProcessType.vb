@@ -524,6 +524,7 @@ Public Class ProcessType
             For index As Integer = 0 To checkedValues.Length - 1
                 checkedValue = CInt(checkedValues(index))
                 .ClearFilterParameters()
+                .Id = checkedValue
                 If RecordExists(filterArguments) = False Then
                     AddNew()
                     ' Events are not broadcast per item. The first failure returns at once,

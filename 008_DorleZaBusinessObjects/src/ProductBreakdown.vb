@@ -487,9 +487,13 @@ Public Class ProductBreakdown
                    For x = 0 To checkedValues.Length - 1
                        myCheckedValue = CInt(checkedValues(x)) ' do not want to perform anything in the with block which relates to the argument values passed in
                        .ClearFilterParameters()
+                       .ProductId("=") = filterParentId
+                       .SubProductId("=") = myCheckedValue
                        If Not Me.RecordExists(filterArgs) Then
                            ' Record is Not in database, so we need to add it.
                            Me.AddNew()
+                           Me.ProductId = filterParentId
+                           Me.SubProductId = myCheckedValue
                            Dim oResult = Me.SaveRecord(False)
                            If oResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK Then Return oResult
                        End If
@@ -498,7 +502,8 @@ Public Class ProductBreakdown
                    For x = 0 To unCheckedValues.Length - 1
                        myUnCheckedValue = CInt(unCheckedValues(x)) ' do not want to perform anything in the with block which relates to the argument values passed in
                        .ClearFilterParameters()
-                       .Id("=") = myUnCheckedValue
+                       .ProductId("=") = filterParentId
+                       .SubProductId("=") = myUnCheckedValue
                        If Me.RecordExists(filterArgs) Then
                            EnforceDelete = True
                            Dim oResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -597,14 +602,15 @@ Public Class ProductBreakdown
 #Region "Data Validation Methods"
 
    ''' <summary>
-   ''' Only zero is treated as unspecified. Any other value passes these checks.
+   ''' Zero, or the -1 column default for the ids, is treated as unspecified. Any other value
+   ''' passes these checks.
    ''' </summary>
    Public Overrides Function ValidateRecord() As System.Collections.Generic.List(Of Torvovia.Interfaces.IValidateRecordResult)
        Dim listFieldErrors As New List(Of Torvovia.Interfaces.IValidateRecordResult)
-       If Me.ProductId = 0 Then
+       If Me.ProductId = 0 OrElse Me.ProductId = -1 Then
            listFieldErrors.Add(New Torvovia.Core.ValidateRecordResult(FieldNames.ProductId, "Product must be specified."))
        End If
-       If Me.SubProductId = 0 Then
+       If Me.SubProductId = 0 OrElse Me.SubProductId = -1 Then
            listFieldErrors.Add(New Torvovia.Core.ValidateRecordResult(FieldNames.SubProductId, "Sub Product must be specified."))
        End If
        If Me.Quantity = 0 Then

@@ -700,6 +700,7 @@ Public Class ProductCodeAttributeType
 												'Check that the record to be added is not already on the database
 
 												.ClearFilterParameters()
+												.Id("=") = selectedId
 
 												If RecordExists(filterArgs) = False Then
 

@@ -686,6 +686,7 @@ Public Class ProductCodeFieldType
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim childId As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .Id() = childId
 
                         If Not RecordExists(filterargs) Then
                             AddNew()
@@ -964,7 +965,7 @@ Public Class ProductCodeFieldType
                 Catch ex As Exception
 
                     If TypeOf (ex) Is SqlClient.SqlException Then
-                        ' Only this SqlException error code is turned into the foreign-key
+                        ' Only this SqlException error number is turned into the foreign-key
                         ' constraint message. Every other exception gets the generic delete
                         ' message, and neither audit nor broadcast runs.
                         If CType(ex, SqlClient.SqlException).Number = 547 Then

@@ -709,7 +709,7 @@ Public Class ProductColour
     Public Overrides Function ValidateRecord() As List(Of Torvovia.Interfaces.IValidateRecordResult)
         Dim ListOfErrors As New List(Of IValidateRecordResult)
 
-        If ProduceId = 0 Then
+        If ProduceId = 0 OrElse ProduceId = -1 Then
             ListOfErrors.Add(New ValidateRecordResult(FieldNames.ProduceId, "Produce must be specified."))
         End If
 

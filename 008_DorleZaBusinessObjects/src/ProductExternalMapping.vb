@@ -615,7 +615,7 @@ Public Class ProductExternalMapping
         If String.IsNullOrEmpty(ExternalMappingCode) Then
             errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "External Mapping Code must be specified."))
         End If
-        If ProductId = 0 Then
+        If ProductId = 0 OrElse ProductId = -1 Then
             errors.Add(New ValidateRecordResult("ProductId", "Product must be specified."))
         End If
         Return errors

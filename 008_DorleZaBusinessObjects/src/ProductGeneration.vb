@@ -451,6 +451,7 @@ Public Class ProductGeneration
             For Indx As Integer = 0 To checkedValues.Length - 1
                 newId = CInt(checkedValues(Indx))
                 .ClearFilterParameters()
+                .Id("=") = newId
                 If Not RecordExists(filterArgs) Then
                     AddNew()
                     Dim result = SaveRecord(False)
@@ -1269,11 +1270,12 @@ Public Class ProductGeneration
 
     'used for finding max timestamp
     Function GetMaxTimestamp() As Byte()
-        Dim sql As String = "SELECT MAX(ConcurTimeStamp) FROM Season"
+        Dim sql As String = "SELECT MAX(ConcurTimeStamp) FROM " & TABLE_NAME
         Dim myDb As Database = CType(mSysArgs, SystemArguments).Db
         Try
-            Dim cmd As System.Data.Common.DbCommand = myDb.GetSqlStringCommand(sql)
-            Return ExecuteScalar(Of Byte())(mSysArgs, mDbTransaction, cmd, Nothing)
+            Using cmd As System.Data.Common.DbCommand = myDb.GetSqlStringCommand(sql)
+                Return ExecuteScalar(Of Byte())(mSysArgs, mDbTransaction, cmd, Nothing)
+            End Using
         Catch ex As Exception
             Throw ex
         End Try

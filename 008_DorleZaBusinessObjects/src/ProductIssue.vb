@@ -990,6 +990,7 @@ Public Class ProductIssue
                         idToCheck = checkedValues(Index)
                         'Check if id is set. If it is not set then set it.
                         .ClearFilterParameters()
+                        .Id("=") = idToCheck
 
                         ' An enforced delete is used for unchecked values, so soft-deleted
                         ' rows matching the filter are removed as well.

@@ -652,10 +652,14 @@ Public Class ProductIssueLine
                     For idx = 0 To checkedValues.Length - 1
                         Dim FoundId As Integer = CType(checkedValues(idx), Integer)
                         .ClearFilterParameters()
+                        .ProductIssueId("=") = ParentIdInt
+                        .ProductId("=") = FoundId
                         RecordFound = Me.RecordExists(filterArgs)
                         If Not RecordFound Then
                             Dim SaveResult As IMethodResult
                             Me.AddNew()
+                            Me.ProductIssueId = ParentIdInt
+                            Me.ProductId = FoundId
 
                             SaveResult = SaveRecord(False)
                             If SaveResult.Result <> IMethodResult.MethodResultStatus.Successful Then
@@ -667,7 +671,8 @@ Public Class ProductIssueLine
                     For idx = 0 To unCheckedValues.Length - 1
                         Dim FoundId As Integer = CType(unCheckedValues(idx), Integer)
                         .ClearFilterParameters()
-                        .Id("=") = FoundId
+                        .ProductIssueId("=") = ParentIdInt
+                        .ProductId("=") = FoundId
                         RecordFound = Me.RecordExists(filterArgs)
                         If RecordFound Then
                             Dim DeleteResult As IMethodResult

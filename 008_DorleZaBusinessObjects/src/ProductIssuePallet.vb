@@ -541,7 +541,7 @@ Imports System.Runtime.Serialization
             c = New DataColumn(DISPLAY_FIELDNAME, GetType(Integer)) : c.DefaultValue = 0
             .Columns.Add(c)
 
-            ' PalletId defaults to -1, not 0. ValidateRecord only rejects 0, and the Pallet
+            ' PalletId defaults to -1, not 0. ValidateRecord rejects 0 and -1, and the Pallet
             ' property treats -1 as no pallet.
             c = New DataColumn("PalletId", GetType(Integer)) : c.DefaultValue = -1
             .Columns.Add(c)
@@ -1034,7 +1034,7 @@ Imports System.Runtime.Serialization
         End If
 
         ' PalletId
-        If Me.PalletId = 0 Then
+        If Me.PalletId = 0 OrElse Me.PalletId = -1 Then
             errors.Add(New ValidateRecordResult("PalletId", "Pallet must be specified."))
         End If
 

@@ -543,6 +543,7 @@ Imports System.Runtime.Serialization
           For i As Integer = 0 To checkedValues.Length - 1
             productIssueTypeId = CInt(checkedValues(i))
             .ClearFilterParameters()
+            .Id = productIssueTypeId
             If Not RecordExists(filterArgs) Then
               ' Add record
               AddNew()
@@ -763,7 +764,7 @@ Imports System.Runtime.Serialization
     ' Only a boxed Integer 0 matches here. A Long 0 or the string "0" does not equal Integer 0 and
     ' gets past this check.
     If value.Equals(CInt(0)) Then
-      Return New MethodResult(MethodResult.MethodResultStatus.Fail, "Unable to delete " & ClassNameAsWords & " & record where ProductIssueTypeId has not been specified.")
+      Return New MethodResult(MethodResult.MethodResultStatus.Fail, "Unable to delete " & ClassNameAsWords & " record where ProductIssueTypeId has not been specified.")
     End If
 
     Select Case mSysArgs.ClientType

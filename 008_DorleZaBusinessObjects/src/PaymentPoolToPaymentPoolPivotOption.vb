@@ -479,6 +479,7 @@ Public Class PaymentPoolToPaymentPoolPivotOption
               Me.AddNew()
               Me.PaymentPoolId = iParentId
               Me.PaymentPoolPivotOptionId = iFilterValue
+              Me.SortOrder = i + 1
               Dim oRes As Torvovia.Interfaces.IMethodResult = Me.SaveRecord(False)
               If oRes.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
                 Return oRes

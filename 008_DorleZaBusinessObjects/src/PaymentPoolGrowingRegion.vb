@@ -625,7 +625,7 @@ Public Class PaymentPoolGrowingRegion
 	Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
 		Dim errors As New List(Of IValidateRecordResult)
 		If Me.PaymentPoolId = 0 Then errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Payment Pool must be specified."))
-		If Me.GrowingRegionId = 0 Then errors.Add(New ValidateRecordResult("GrowingRegionId", "Growing Region must be specified."))
+		If Me.GrowingRegionId = 0 OrElse Me.GrowingRegionId = -1 Then errors.Add(New ValidateRecordResult("GrowingRegionId", "Growing Region must be specified."))
 		Return errors
 	End Function
 

@@ -633,11 +633,11 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
         Dim result As New List(Of Torvovia.Interfaces.IValidateRecordResult)
 
-        ' 0 counts as "not specified".
-        If Me.PaymentPoolId = 0 Then
+        ' 0 and the -1 default count as "not specified".
+        If Me.PaymentPoolId = 0 OrElse Me.PaymentPoolId = -1 Then
             result.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Payment Pool must be specified."))
         End If
-        If Me.ProductSizeId = 0 Then
+        If Me.ProductSizeId = 0 OrElse Me.ProductSizeId = -1 Then
             result.Add(New ValidateRecordResult("ProductSizeId", "Product Size must be specified."))
         End If
 
@@ -1369,7 +1369,6 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
             bDataColumn = New DataColumn(DISPLAY_FIELDNAME, GetType(System.Int32))
             ' -1 means "no pool chosen". The PaymentPool getter checks for this value.
-            ' ValidateRecord rejects only 0.
             bDataColumn.DefaultValue = -1
             .Columns.Add(bDataColumn)
 

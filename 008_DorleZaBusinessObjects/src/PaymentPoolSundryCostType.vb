@@ -807,18 +807,18 @@ Partial Public Class PaymentPoolSundryCostType
 #Region "Main Business Object Validation & Security - Add Custom Code as required"
 
     ''' <summary>
-    ''' Only the value 0 is rejected for either id. This check does not stop a delete.
+    ''' 0 and the -1 column default are rejected for either id. This check does not stop a delete.
     ''' </summary>
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         'Description: After all validations have been passed the record can then be saved, the record has been validated. Note this code will not prevent a delete from occuring. 
         '             For data integrity then child table data must be deleted through this class also.
         Dim aryErrors As New List(Of IValidateRecordResult)
 
-        If Me.PaymentPoolId = 0 Then
+        If Me.PaymentPoolId = 0 OrElse Me.PaymentPoolId = -1 Then
             aryErrors.Add(New ValidateRecordResult(PaymentPoolSundryCostType.DISPLAY_FIELDNAME, "Payment Pool must be specified."))
         End If
 
-        If Me.SundryCostTypeId = 0 Then
+        If Me.SundryCostTypeId = 0 OrElse Me.SundryCostTypeId = -1 Then
             aryErrors.Add(New ValidateRecordResult(PaymentPoolSundryCostType.FieldNames.SundryCostTypeId, "Sundry Cost Type must be specified."))
         End If
 

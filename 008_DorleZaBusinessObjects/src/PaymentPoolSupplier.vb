@@ -786,7 +786,7 @@ Public Class PaymentPoolSupplier
             listOfValidateRecordResult.Add(New ValidateRecordResult("PaymentPoolId", "Payment Pool must be specified."))
         End If
 
-        If SupplierId = 0 Then
+        If SupplierId = 0 OrElse SupplierId = -1 Then
             listOfValidateRecordResult.Add(New ValidateRecordResult("SupplierId", "Supplier must be specified."))
         End If
 

@@ -586,12 +586,12 @@ Public Class PaymentPoolToPaymentPoolPivotOption
     myDb.AddOutParameter(myDbCommand, "ReturnId", DbType.Int32, 4)
   End Sub
   ''' <summary>
-  ''' Only the value 0 counts as missing, so negative numbers pass. Each missing field adds its own
-  ''' entry, so all three can be reported together.
+  ''' A pool id of 0 or the -1 column default, and an option id or sort order of 0, count as
+  ''' missing. Each missing field adds its own entry, so all three can be reported together.
   ''' </summary>
   Public Overrides Function ValidateRecord() As List(Of Torvovia.Interfaces.IValidateRecordResult)
     Dim validateRes As New List(Of Torvovia.Interfaces.IValidateRecordResult)
-    If Me.PaymentPoolId = 0 Then
+    If Me.PaymentPoolId = 0 OrElse Me.PaymentPoolId = -1 Then
       validateRes.Add(New Torvovia.Core.ValidateRecordResult(PaymentPoolToPaymentPoolPivotOption.DISPLAY_FIELDNAME, "Payment Pool must be specified."))
     End If
     If Me.PaymentPoolPivotOptionId = 0 Then

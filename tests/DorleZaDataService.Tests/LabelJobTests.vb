@@ -82,6 +82,12 @@ Partial Public Class HostedServiceTests
             HostedServiceFixture.Succeeded(printer.SaveRecord())
             Dim full As PalletCardFormat = NewCardFormat("FULL1", 2, CInt(printer.ID))
             Dim temp As PalletCardFormat = NewCardFormat("TEMP1", 1, CInt(printer.ID))
+            ' The user's stored mapping is saved again unchanged, not refused as a duplicate of itself.
+            Dim mapped As New PrinterPalletCardFormatMap.FilterArguments
+            mapped.PalletCardFormatId("=") = CInt(full.ID)
+            Dim map As New PrinterPalletCardFormatMap(args)
+            HostedServiceFixture.Succeeded(map.OpenRecordByFilterArguments(mapped))
+            HostedServiceFixture.Succeeded(map.SaveRecord())
             ' Two pallets, each holding a pack of a pack job.
             Dim job As PackJob = NewPackJob()
             Dim numbers As New List(Of String), palletIds As New List(Of Integer)

@@ -106,7 +106,29 @@ Partial Public Class HostedServiceTests
         Assert.Equal("", _host.Service.UpdatePalletWeight(number, 100D, Nothing))
         Dim packs = New Pack(args).ListAsPacks(New Pack.FilterArguments With {.PalletId = palletId})
         Assert.Equal({40D, 40D}, packs.Select(Function(p) p.Weight))
+        ' A weight that does not split into whole kilograms keeps its fraction on the pallet's packs.
+        Assert.Equal("", _host.Service.UpdatePalletWeight(number, 100.5D, Nothing))
+        Assert.Equal(80.5D, pallet.PackWeight(True))
         Assert.StartsWith("Error opening pallet NOPAL1:", _host.Service.UpdatePalletWeight("NOPAL1", 100D, Nothing))
+    End Sub
+
+    <Fact>
+    Public Sub APalletsPackListCountsItsOwnPacksBesideThoseOfItsSourcePalletOnce()
+        Dim args = _host.App.SysArgs
+        Dim job As PackJob = NewPackJob()
+        Dim errMsg As String = "", allowMixed As Boolean, sourceId As Integer, palletId As Integer
+        _host.Service.CreateNewPallet(allowMixed, sourceId, "station1", -1, _host.FacilityId)
+        _host.Service.CreateNewPallet(allowMixed, palletId, "station1", -1, _host.FacilityId)
+        For Each id As Integer In {sourceId, sourceId, palletId, palletId}
+            HostedServiceFixture.Succeeded(New Pack(args) With {.PalletId = id}.CreatePacks(job, errMsg, Nothing, PackStatus.PackStatusIndex.Instore))
+        Next
+        Dim pallet As New Pallet(args)
+        HostedServiceFixture.Succeeded(pallet.OpenRecord(palletId))
+        pallet.SourcePalletId = sourceId
+        HostedServiceFixture.Succeeded(pallet.SaveRecord())
+
+        Dim row As DataRow = Assert.Single(pallet.GetPalletPackList().AsEnumerable())
+        Assert.Equal((job.ProductId, 4), (CInt(row("ProductId")), CInt(row("Quantity"))))
     End Sub
 
     <Fact>

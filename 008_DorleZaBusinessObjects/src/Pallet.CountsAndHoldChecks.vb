@@ -725,17 +725,13 @@ WHERE (Pallet.PalletId IN ({0}))", String.Join(",", palletIds))
 
         ' Every grouped row is read, and True is returned when any one is held. No row comes back
         ' when no pallet matches the filter, and that case returns False.
-        If dataTable.Rows.Count > 0 Then
-            For Each row As DataRow In dataTable.Rows
-                Dim palletHold As Boolean = (RadExtensions.NzInt(row, "PalletHold") = 1 AndAlso RadExtensions.NzInt(row, "HoldType") = 1)
-                Dim sourcePalletHold As Boolean = (RadExtensions.NzInt(row, "SourcePalletHold") = 1 AndAlso RadExtensions.NzInt(row, "SourceHoldType") = 1)
-                ' The pallet's own hold wins. Otherwise the source pallet's hold decides.
-                If If(palletHold, True, sourcePalletHold) Then Return True
-            Next
-            Return False
-        Else
-            Return False
-        End If
+        For Each row As DataRow In dataTable.Rows
+            Dim palletHold As Boolean = (RadExtensions.NzInt(row, "PalletHold") = 1 AndAlso RadExtensions.NzInt(row, "HoldType") = 1)
+            Dim sourcePalletHold As Boolean = (RadExtensions.NzInt(row, "SourcePalletHold") = 1 AndAlso RadExtensions.NzInt(row, "SourceHoldType") = 1)
+            ' The pallet's own hold wins. Otherwise the source pallet's hold decides.
+            If If(palletHold, True, sourcePalletHold) Then Return True
+        Next
+        Return False
 
     End Function
 

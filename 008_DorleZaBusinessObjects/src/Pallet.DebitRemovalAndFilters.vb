@@ -316,13 +316,14 @@ FROM Pallet INNER JOIN
 		' Location stays DBNull when vw_PalletLocations has no row for this pallet number.
 		dt.Columns.Add("Location")
 
-		If dtLocation.Rows.Count > 0 AndAlso dt.Rows.Count > 0 Then
-			dt.Rows(0).Item("Location") = dtLocation.Rows(0).Item("CurrentLocation")
-		End If
-
 		' An unknown pallet number, or one with no packs, leaves dt empty, and the empty
 		' table is returned.
 		If dt.Rows.Count = 0 Then Return dt
+
+		If dtLocation.Rows.Count > 0 Then
+			dt.Rows(0).Item("Location") = dtLocation.Rows(0).Item("CurrentLocation")
+		End If
+
 		Dim palletId As Integer = dt.Rows(0).NzInt("PalletId")
 
 		Dim txnPallet As New Pallet(mSysArgs) With {.ID = palletId}

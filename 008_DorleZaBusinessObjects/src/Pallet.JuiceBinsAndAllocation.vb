@@ -341,8 +341,7 @@ Partial Public Class Pallet
 		Dim args As New Pallet.FilterArguments()
 		args.Id("=") = ID
 		args.PalletStatusId("=") = 1
-		Dim dataTable = GetOriginalPalletData(args)
-		Return dataTable.Rows.Cast(Of DataRow)().Select(Function(r) r("PalletId")).Distinct().Count() > 1
+		Return HasRelatedPallets(args)
 
 	End Function
 

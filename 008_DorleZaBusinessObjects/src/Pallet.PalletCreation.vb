@@ -543,7 +543,6 @@ Partial Public Class Pallet
                             Throw New Exception(iMr.ErrorMessage)
                         End If
 
-                        Dim requestedPacks As Integer = numberOfPacks
                         Dim blankPackTotal As Integer = 0
                         For Each hOfP In scannedPacks.AsEnumerable.GroupBy(Function(row) row.NzInt("PickerId"))
                             packNumbers = (From row In hOfP Select row.NzStr("PackNumber")).ToList
@@ -551,7 +550,7 @@ Partial Public Class Pallet
                             ' group's row count becomes the pack quantity and an empty list is
                             ' passed on. The unnumbered groups' counts are summed, and that
                             ' total reaches UnitQuantity below.
-                            Dim groupPacks As Integer = requestedPacks
+                            Dim groupPacks As Integer = numberOfPacks
                             If packNumbers.Count > 0 AndAlso packNumbers(0) = "" Then
                                 groupPacks = packNumbers.Count
                                 blankPackTotal += groupPacks

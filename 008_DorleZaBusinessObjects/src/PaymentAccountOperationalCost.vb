@@ -670,9 +670,7 @@ Public Class PaymentAccountOperationalCost
         If PaymentAccountId <= 0 Then
             errors.Add(New ValidateRecordResult(PaymentAccountOperationalCost.DISPLAY_FIELDNAME, "Payment Account must be specified."))
         End If
-        If SundryCostTypeId = 0 Then
-            errors.Add(New ValidateRecordResult("SundryCostTypeId", "Operational Cost Type must be specified."))
-        ElseIf SundryCostTypeId < 0 Then
+        If SundryCostTypeId <= 0 Then
             errors.Add(New ValidateRecordResult("SundryCostTypeId", "Operational Cost Type must be specified."))
         End If
         Return errors

@@ -3456,7 +3456,6 @@ WHERE
         Dim myresult As IMethodResult = Nothing
         Dim cn As System.Data.Common.DbConnection = Nothing
         Dim objTrans As System.Data.Common.DbTransaction = Nothing
-        Dim committed As Boolean = False
 
         Try
 
@@ -3536,12 +3535,12 @@ WHERE
             newPlantingId = CInt(plantingNew.ID)
             If myresult.Result <> IMethodResult.MethodResultStatus.Success Then Return myresult
             objTrans.Commit()
-            committed = True
+            objTrans = Nothing
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
             Return New MethodResult(ex)
         Finally
-            If objTrans IsNot Nothing AndAlso Not committed Then objTrans.Rollback()
+            If objTrans IsNot Nothing Then objTrans.Rollback()
             If cn IsNot Nothing Then cn.Close()
         End Try
 

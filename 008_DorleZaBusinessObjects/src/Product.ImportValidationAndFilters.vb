@@ -163,8 +163,8 @@ Partial Public Class Product
         Dim filterArgs As New Product.FilterArguments
         filterArgs.Id = productId
 
-        Dim sql As String = "SELECT" & " " & "Product_1.ProductId" & vbCrLf _
-                          & "                        FROM" & " " & "Product INNER JOIN" & vbCrLf _
+        Dim sql As String = "SELECT Product_1.ProductId" & vbCrLf _
+                          & "                        FROM Product INNER JOIN" & vbCrLf _
                           & New String(" "c, 23) & "Product AS Product_1 ON Product.ExternalProductCode = Product_1.ExternalProductCode"
 
         Dim orderBy As String = String.Empty

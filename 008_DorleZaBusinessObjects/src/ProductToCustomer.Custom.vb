@@ -486,7 +486,7 @@ Partial Public Class ProductToCustomer
         ' implementation throws to the caller.
         Dim dbReports As Database = DirectCast(mSysArgs, SystemArguments).Db
         Try
-            Dim dbCommand As DbCommand = dbReports.GetSqlStringCommand(sqlProductLeft)
+            Using dbCommand As DbCommand = dbReports.GetSqlStringCommand(sqlProductLeft)
             dbReports.AddInParameter(dbCommand, "CustomerId", DbType.Int32, selectedCustomerId)
             ' A live link is one whose DeletedDate equals EmptyDateValue; the same parameter
             ' serves both halves of the UNION.
@@ -496,11 +496,12 @@ Partial Public Class ProductToCustomer
             Return Data.ExecuteDataTable(mSysArgs, mDbTransaction, dbCommand) _
                 .AsEnumerable() _
                 .Select(Function(dr As DataRow) dr.NzInt(DISPLAY_FIELDNAME))
+            End Using
 
         Catch ex As Exception
-            ' Any failure inside the Try returns an empty list, so callers cannot tell an
-            ' error from a customer with no products.
-            Return New List(Of Integer)
+            ' Any failure inside the Try is passed on to the caller, so an error is not
+            ' mistaken for a customer with no products.
+            Throw
         End Try
 
 

@@ -159,7 +159,8 @@ Public Class ProductionPlanOrderLineHelper
     ''' </summary>
     Private Shared Sub UpdateQuantityForMatchingLines(sysArgs As ISystemArguments, productionPlanId As Integer, tran As DbTransaction, ByRef lines As IEnumerable(Of DataRow))
         ' Create table to contain additional rows to merge with existing rows
-        Dim _additionalRows As DataTable = lines.CopyToDataTable().Clone()
+        If Not lines.Any() Then Exit Sub
+        Dim _additionalRows As DataTable = lines.First().Table.Clone()
         Dim _planOrderLine As New ProductionPlanToOrderLine(sysArgs, tran)
 
         For Each row As DataRow In lines

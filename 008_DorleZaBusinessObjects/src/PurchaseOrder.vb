@@ -2151,8 +2151,8 @@ Public Class PurchaseOrder
                 Return Torvovia.Core.Data.ExecuteScalar(Of Integer)(Me.mSysArgs, Me.mDbTransaction, cmd, 0)
             End Using
         Catch ex As Exception
-            ' Any failure returns 1, including a stored number that cannot be cast to int.
-            Return 1
+            ' Any failure is passed to the caller, including a stored number that cannot be cast to int.
+            Throw
         End Try
     End Function
 

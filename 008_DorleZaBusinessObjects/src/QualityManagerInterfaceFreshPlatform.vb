@@ -97,6 +97,7 @@ Public Class QualityManagerInterfaceFreshPlatform
                 Next
             Next
         Catch ex As Exception
+            _sysargs.LogError($"Reject Analysis Exception : {ex.Message}")
         End Try
         Return dt
     End Function
@@ -185,12 +186,11 @@ Public Class QualityManagerInterfaceFreshPlatform
         AssessmentRequest.FacilityCode = config.FreshPlatformFacility
 
 
-        ' Each pass replaces Attributes with a new one-item list, so the request carries only
-        ' the last filter's attribute type, set to the receipt number. With no filters,
-        ' Attributes is never assigned here.
+        ' Each filter's attribute type is added to Attributes, set to the receipt number. With
+        ' no filters, Attributes is never assigned here.
+        Dim attributes As New List(Of AttributeRequest)
         For Each conf In config.FreshPlatformReportFilters
             Dim attributeRequest As New AttributeRequest() With {.AttributeTypeId = conf.FreshPlatformReportAttributeTypeId, .AttributeValue = receiptNumber}
-            Dim attributes As New List(Of AttributeRequest)
             attributes.Add(attributeRequest)
             AssessmentRequest.Attributes = attributes
         Next
@@ -297,7 +297,7 @@ Public Class QualityManagerInterfaceFreshPlatform
                         row("ResultSetItem") = assessment.ResultSetItem
 
                         If assessment.Images.Count > 0 Then
-                            Dim wb As New Net.WebClient
+                            Using wb As New Net.WebClient
                             For Each img In assessment.Images
                                 Dim imgRow As DataRow = Table4.NewRow
                                 imgRow("AssessmentId") = assessment.AssessmentId
@@ -307,6 +307,7 @@ Public Class QualityManagerInterfaceFreshPlatform
                                 imgRow("Comments") = img.Notes
                                 Table4.Rows.Add(imgRow)
                             Next
+                            End Using
                         End If
 
                         ' The assessment row is added only after its images download, so a
@@ -331,7 +332,9 @@ Public Class QualityManagerInterfaceFreshPlatform
                         'TABLE 3 - FINDINGS
                         '----------------
                         For Each group In assessment.FindingTypeGroups.OrderBy(Function(x) x.FindingTypeGroupSortOrder)
-                            For Each find In group.Findings.OrderBy(Function(x) x.FindingTypeSortOrder)
+                            ' A null finding is left out before the sort, whose key would
+                            ' otherwise dereference it and end this produce's data.
+                            For Each find In group.Findings.Where(Function(x) x IsNot Nothing).OrderBy(Function(x) x.FindingTypeSortOrder)
                                 If find IsNot Nothing Then
                                     ' Findings with no esr value or a numeric zero are
                                     ' skipped. A non-numeric esr is kept and stored as the
@@ -355,7 +358,7 @@ Public Class QualityManagerInterfaceFreshPlatform
                                 ' Finding images go into the same Images table keyed only by
                                 ' AssessmentId, the same as assessment-level images.
                                 If find.Images.Count > 0 Then
-                                    Dim wb As New Net.WebClient
+                                    Using wb As New Net.WebClient
                                     For Each img In find.Images
                                         Dim imgRow As DataRow = Table4.NewRow
                                         imgRow("AssessmentId") = assessment.AssessmentId
@@ -363,12 +366,13 @@ Public Class QualityManagerInterfaceFreshPlatform
                                         imgRow("Comments") = img.Notes
                                         Table4.Rows.Add(imgRow)
                                     Next
+                                    End Using
                                 End If
                             Next
                         Next
                     Next
                 Catch ex As Exception
-
+                    _sysargs.LogError($"Assessment Exception for ProduceId {item} : {ex.Message}")
                 End Try
             Next
 
@@ -421,18 +425,20 @@ Public Class QualityManagerInterfaceFreshPlatform
         ' The client is built and logged in once per instance. Later calls reuse the bearer
         ' token set below on the default headers.
         If _httpClient Is Nothing Then
-            _httpClient = New Net.Http.HttpClient
+            Dim client As New Net.Http.HttpClient
             ' The base address comes from the registry setting, not the apiUrl given to the
             ' constructor, which only feeds _service.
-            _httpClient.BaseAddress = New Uri(Registry.AppReg(_sysargs).FreshPlatformApiUrl)
+            client.BaseAddress = New Uri(Registry.AppReg(_sysargs).FreshPlatformApiUrl)
 
             Dim loginReq As New FreshPlatformApiCommunication.LoginRequest() With {.username = "qualityapiuser", .password = "<password>"}
-            Dim loginPostResponse = Await _httpClient.PostAsync("api/Auth/login",
+            Dim loginPostResponse = Await client.PostAsync("api/Auth/login",
                                                                 New Net.Http.StringContent(JsonConvert.SerializeObject(loginReq),
                                                                                            System.Text.Encoding.UTF8, "application/json"))
+            loginPostResponse.EnsureSuccessStatusCode()
             Dim loginObject = JsonConvert.DeserializeObject(Of FreshPlatformApiCommunication.LoginResponse)(Await loginPostResponse.Content.ReadAsStringAsync)
 
-            _httpClient.DefaultRequestHeaders.Authorization = New Net.Http.Headers.AuthenticationHeaderValue("Bearer", loginObject.Token)
+            client.DefaultRequestHeaders.Authorization = New Net.Http.Headers.AuthenticationHeaderValue("Bearer", loginObject.Token)
+            _httpClient = client
         End If
 
         Return _httpClient

@@ -42,10 +42,10 @@ Friend Class Field
     End Function
 
     ''' <summary>
-    ''' Equality compares the aliased text, so the same field under two aliases counts as two
-    ''' fields.
+    ''' Equality compares the select text, so the same field under two aliases, or a plain field
+    ''' beside an aggregate of it (SUM, COUNT...), counts as two fields.
     ''' </summary>
-    Public Overloads Function Equals(obj As Object) As Boolean
+    Public Overrides Function Equals(obj As Object) As Boolean
         If obj Is Nothing OrElse Not Me.GetType().Equals(obj.GetType()) Then
             Return False
         End If
@@ -54,7 +54,7 @@ Friend Class Field
 
         'If the field name and the table name are the same then the field objects are equal.
 
-        If Me.AppendTableName() = bf2.AppendTableName() Then
+        If Me.SelectStatement = bf2.SelectStatement Then
             Return True
         Else
             Return False
@@ -65,9 +65,9 @@ Friend Class Field
     ''' <summary>
     ''' Kept consistent with Equals by hashing the same text.
     ''' </summary>
-    Public Overloads Function GetHashCode() As Integer
+    Public Overrides Function GetHashCode() As Integer
 
-        Return Me.AppendTableName().GetHashCode()
+        Return Me.SelectStatement.GetHashCode()
 
     End Function
 

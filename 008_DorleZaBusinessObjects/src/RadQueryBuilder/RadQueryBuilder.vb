@@ -61,6 +61,12 @@ Public Class RadQueryBuilder
     Friend Function Join(Of T As BaseBusinessClass)(joinType As JoinType, Optional businessObject As BaseBusinessClass = Nothing, Optional primaryKey As String = "", Optional foreignKey As String = "") As RadQueryBuilder
         ' Instantiate an object of the join class type.
         Dim foreignObject As BaseBusinessClass = CreateBusinessObjectInstance(Of T)()
+        ' With no businessObject, T is the table joined onto the base table, e.g.
+        ' Grower.GrowerId = Pallet.GrowerId for a Pallet query joining Grower.
+        If businessObject Is Nothing Then
+            businessObject = foreignObject
+            foreignObject = _baseTable
+        End If
 
         ' If no ForeignKey is provided, try to lookup a property which joins to businessObject 
         ' and get the businessObjects PrimaryKeyFieldName.
@@ -132,13 +138,18 @@ Public Class RadQueryBuilder
     Private Sub SelectAllEx()
         'Select all of the _baseTable fields and add them to the _fields list
         Array.ForEach(Of String)(_baseTable.GetFieldNames(), _
-            Sub(f As String) _fields.Add(New Field() With {.TableName = _baseTable.TableName, .FieldName = f}))
+            Sub(f As String) AddFieldOnce(_baseTable.TableName, f))
 
         'Loop Through each foreign key joined object, selecting all of their fields.
         For Each bc In _foreignTables.Keys
             Array.ForEach(Of String)(bc.GetFieldNames(), _
-                    Sub(f As String) _fields.Add(New Field() With {.TableName = bc.TableName, .FieldName = f}))
+                    Sub(f As String) AddFieldOnce(bc.TableName, f))
         Next bc
+    End Sub
+
+    Private Sub AddFieldOnce(tableName As String, fieldName As String)
+        Dim bf As New Field With {.TableName = tableName, .FieldName = fieldName}
+        If Not _fields.Contains(bf) Then _fields.Add(bf)
     End Sub
 
     Public Function [Select](Of T As BaseBusinessClass)(fieldList As IEnumerable(Of String)) As RadQueryBuilder
@@ -302,8 +313,7 @@ Public Class RadQueryBuilder
         ' If the selct all flag is turned on, then select all of the field for the
         ' BaseBusinessClass and all of the fields of the Foreign Tables.
         If (_selectAll) Then
-            ' This appends to _fields on every call, so the select list grows each time GetQuery
-            ' runs with SelectAll on.
+            ' Fields already in _fields are not added again when GetQuery runs more than once.
             SelectAllEx()
         End If
 
@@ -420,9 +430,9 @@ Public Class RadQueryBuilder
 
         Using cmd As DbCommand = BuildCommand(filterArgs)
 
-            ' The fallback is a new T, so T needs a parameterless constructor; value types give
-            ' 0/False.
-            ExecuteScaler = Torvovia.Core.Data.ExecuteScalar(Of T)(business.SysArgs, business.DbTransaction, cmd, Activator.CreateInstance(Of T)())
+            ' The fallback is a new T when T has a parameterless constructor, otherwise Nothing;
+            ' value types give 0/False.
+            ExecuteScaler = Torvovia.Core.Data.ExecuteScalar(Of T)(business.SysArgs, business.DbTransaction, cmd, If(GetType(T).IsValueType OrElse GetType(T).GetConstructor(Type.EmptyTypes) IsNot Nothing, Activator.CreateInstance(Of T)(), Nothing))
 
         End Using
 
@@ -467,9 +477,8 @@ Public Class RadQueryBuilder
     End Function
     Private Function CreateBusinessObjectInstance(ByVal businessObjectType As Type) As BaseBusinessClass
 
-        ' Only direct subclasses of BaseBusinessClass pass; a type that derives through another
-        ' class throws InvalidCastException.
-        If GetType(BaseBusinessClass) Is businessObjectType.BaseType Then
+        ' Any subclass of BaseBusinessClass passes; other types throw InvalidCastException.
+        If businessObjectType.IsSubclassOf(GetType(BaseBusinessClass)) Then
 
             Return Activator.CreateInstance(businessObjectType, _baseTable.SysArgs, _baseTable.DbTransaction)
 

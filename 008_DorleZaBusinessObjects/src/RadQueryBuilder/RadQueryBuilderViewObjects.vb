@@ -31,7 +31,7 @@ Namespace RadQueryBuilder
 
 
         Private Sub SelectAllEx()
-            Array.ForEach(_baseView.GetFieldNames, Sub(f) _fields.Add(New Field With {.TableName = _baseView.TableName, .FieldName = f}))
+            [Select](_baseView, _baseView.GetFieldNames.AsEnumerable)
         End Sub
 
         Public Function [Select](Of T As BaseViewObject)(fieldList As IEnumerable(Of String)) As RadQueryBuilderViewObjects
@@ -155,6 +155,7 @@ Namespace RadQueryBuilder
         Public Function GetQuery(Optional fargs As IFilterArguments = Nothing) As String
             Dim strQuery As String = String.Empty
             Dim baseobject As BaseViewObject = _baseView
+            If fargs Is Nothing Then fargs = Me.FilterArgs
             ' The view's own fields are appended only here, at query time, after any explicitly
             ' selected fields.
             If _selectAll Then
@@ -193,6 +194,7 @@ Namespace RadQueryBuilder
             Dim obj As BaseViewObject = _baseView
             ' GetQuery always gets a filter object from here, so the WHERE text and the command
             ' are built from the same filterArgs.
+            If filterArgs Is Nothing Then filterArgs = Me.FilterArgs
             If filterArgs Is Nothing Then
                 filterArgs = New FilterArguments
                 filterArgs.ClearFilterParameters()
@@ -216,9 +218,9 @@ Namespace RadQueryBuilder
         Public Function ExecuteScaler(Of T)(Optional filterArgs As IFilterArguments = Nothing) As T
             Dim obj As BaseViewObject = _baseView
             Using cmd As System.Data.Common.DbCommand = BuildCommand(filterArgs)
-                ' The default passed is a new T, so T needs a public parameterless constructor.
-                ' Value types have one.
-                Return Data.ExecuteScalar(obj.SysArgs, obj.DbTransaction, cmd, Activator.CreateInstance(Of T))
+                ' The default passed is the default value of T, so T needs no constructor.
+                ' Value types get their zero value.
+                Return Data.ExecuteScalar(obj.SysArgs, obj.DbTransaction, cmd, CType(Nothing, T))
             End Using
         End Function
 

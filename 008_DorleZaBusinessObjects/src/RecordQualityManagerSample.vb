@@ -33,7 +33,8 @@ Public Class RecordQualityManagerSample
             ' Only the phyto count is stored as the lot's sample size. The non-phyto count is
             ' not saved here.
             qcLot.SampleSize = sampleResult.TotalBatchPhytoSampleCount
-            qcLot.SaveRecord()
+            methodResult = qcLot.SaveRecord()
+            If methodResult.Result <> IMethodResult.MethodResultStatus.SUCCESS Then Throw New Exception(String.Format("Could not save Packrun QC Lot in packhouse: {0}", methodResult.ErrorMessage))
             'add markets
             UpdateQcLotMarkets(sampleResult, qcLot)
 
@@ -179,7 +180,9 @@ Public Class RecordQualityManagerSample
                 .PackrunQCLot = qcLotRecord
                 .MarketHolds = marketIds
                 rollUpMethodResult = UpdateQcLotMarkets(marketHoldRecord)
+                If rollUpMethodResult.Result <> IMethodResult.MethodResultStatus.SUCCESS Then Throw New Exception(rollUpMethodResult.ErrorMessage)
                 rollUpMethodResult = RollUpQcLot(packrun.ID, qcLotRecord.ID, bIsNewQcLot)
+                If rollUpMethodResult.Result <> IMethodResult.MethodResultStatus.SUCCESS Then Throw New Exception(rollUpMethodResult.ErrorMessage)
             End With
             Return New MethodResult(IMethodResult.MethodResultStatus.SUCCESS)
         Catch ex As Exception

@@ -504,6 +504,10 @@ Partial Public Class ReportDataFactory
                     ' quantities are then divided by 1 and the pallet is kept.
                     Dim ctDespatches As Decimal = (From row In dtx
                              Select NzStr(row, "DespatchRef")).Distinct().Count()
+                    If showPalletTreatments Then
+                        ctDespatches = ctDespatches * (From row In dtx
+                             Select NzStr(row, "TreatmentStartDate") & "|" & NzStr(row, "TreatmentEndDate") & "|" & NzStr(row, "DaysSinceTreatment")).Distinct().Count()
+                    End If
 
                     If Not ctDespatches = 0 Then
                         Dim dtGrp = dtx.AsEnumerable().GroupBy(Function(row) NzStr(row, "PackProductCode"))
@@ -517,10 +521,11 @@ Partial Public Class ReportDataFactory
                                 Dim tces = NzDec(dr, "TCEs")
                                 ' Example: a pallet on 2 despatches with a row of
                                 ' PackQuantityTotal 40 and TCEs 10 gives PackQuantity 20 and
-                                ' TCEs 5. PackQuantity is overwritten from PackQuantityTotal,
-                                ' which may already hold the pallet-level share set above.
+                                ' TCEs 5. PackQuantity is overwritten from PackQuantityTotal;
+                                ' a pallet-level share set above is already spread over all
+                                ' rows and is copied undivided.
                                 ' PackQuantityTotal itself is left as it is.
-                                Dim packQtyAdjusted = packQty / ctDespatches
+                                Dim packQtyAdjusted = If(CBool(x1.FirstOrDefault().Item("CountUnitsAtPalletLevel")), packQty, packQty / ctDespatches)
                                 Dim tcesAdjusted = tces / ctDespatches
                                 dr("PackQuantity") = packQtyAdjusted
                                 dr("TCEs") = tcesAdjusted

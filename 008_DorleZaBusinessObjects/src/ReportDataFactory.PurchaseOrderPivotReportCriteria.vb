@@ -320,7 +320,7 @@ Partial Public Class ReportDataFactory
             Else
                 filterDescription = String.Empty
             End If
-            SetFilter(ViewTableName, FieldNames.SupplierId, DbType.String, codes, "=", filterDescription, FieldNames.SupplierId)
+            SetFilter(ViewTableName, FieldNames.SupplierId, DbType.String, values, "=", filterDescription, FieldNames.SupplierId)
         End Sub
 
         Public Sub SetPurchaseOrderNumber(value As String, description As String, Optional arithOperator As String = "=")

@@ -52,7 +52,7 @@ Partial Public Class ReportDataFactory
         End If
 
         If Registry.AppReg(sysArgs, transaction).UseAllocatedPalletStatus = True Then
-            allocatedSelectText = ",vw_PalletReport_DespatchPallet.DespatchRef as AllocatedDespatchRef"
+            allocatedSelectText = ",dbo.vw_LatestPalletDespatchAllocation.DespatchRef as AllocatedDespatchRef"
             allocatedJoinText = " LEFT OUTER JOIN dbo.vw_LatestPalletDespatchAllocation On dbo.vw_PalletReport.PalletId = dbo.vw_LatestPalletDespatchAllocation.PalletId "
         End If
         If args.ShowMarketHoldsString Then

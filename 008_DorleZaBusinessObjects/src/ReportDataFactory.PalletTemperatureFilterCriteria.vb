@@ -757,7 +757,7 @@ Partial Public Class ReportDataFactory
 				Return GetFilterValue(ViewTableName, "SupplierModuleCode", String.Empty)
 			End Get
 			Set(ByVal value As String)
-				SetFilter(ViewTableName, "SupplierModuleCode", DbType.String, value, arithOperator, "Supplier Code " & arithOperator & " " & Convert.ToString(value), "SupplierModuleCode")
+				SetFilter(ViewTableName, "SupplierModuleCode", DbType.String, value, arithOperator, "Supplier Module Code " & arithOperator & " " & Convert.ToString(value), "SupplierModuleCode")
 			End Set
 		End Property
 

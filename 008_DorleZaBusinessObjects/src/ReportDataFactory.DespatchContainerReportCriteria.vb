@@ -97,7 +97,7 @@ Partial Public Class ReportDataFactory
         Return GetFilterValue(Of DateTime)(ViewTableName, FieldNames.StartDateTime, GetToParameterName(FieldNames.StartDateTime), Constants.EmptyDateValue)
       End Get
       Set(ByVal value As DateTime)
-        SetFilter(ViewTableName, FieldNames.StartDateTime, DbType.DateTime, value, "<=", "Start Date Time <= " & value.ToShortDateString, GetFromParameterName(FieldNames.StartDateTime))
+        SetFilter(ViewTableName, FieldNames.StartDateTime, DbType.DateTime, value, "<=", "Start Date Time <= " & value.ToShortDateString, GetToParameterName(FieldNames.StartDateTime))
       End Set
     End Property
     ''' <summary>
@@ -155,7 +155,7 @@ Partial Public Class ReportDataFactory
         Return GetFilterValue(Of DateTime)(ViewTableName, FieldNames.EndDateTime, GetToParameterName(FieldNames.EndDateTime), Constants.EmptyDateValue)
       End Get
       Set(ByVal value As DateTime)
-        SetFilter(ViewTableName, FieldNames.EndDateTime, DbType.DateTime, value, "<=", "End Date Time <= " & value.ToShortDateString, GetFromParameterName(FieldNames.EndDateTime))
+        SetFilter(ViewTableName, FieldNames.EndDateTime, DbType.DateTime, value, "<=", "End Date Time <= " & value.ToShortDateString, GetToParameterName(FieldNames.EndDateTime))
       End Set
     End Property
     ''' <summary>
@@ -419,7 +419,7 @@ Partial Public Class ReportDataFactory
         Return GetFilterValue(Of DateTime)(ViewTableName, "OrderDate", GetToParameterName("OrderDate"), Constants.EmptyDateValue)
       End Get
       Set(ByVal value As DateTime)
-        SetFilter(ViewTableName, "OrderDate", DbType.DateTime, value, "<=", "Order Date <= " & value.ToShortDateString, GetFromParameterName("OrderDate"))
+        SetFilter(ViewTableName, "OrderDate", DbType.DateTime, value, "<=", "Order Date <= " & value.ToShortDateString, GetToParameterName("OrderDate"))
       End Set
     End Property
     Public Sub SetDespatchDate(ByVal value As DateTime, ByVal description As String, Optional ByVal arithOperator As String = "=")
@@ -470,7 +470,7 @@ Partial Public Class ReportDataFactory
         Return GetFilterValue(Of DateTime)(ViewTableName, "DespatchDate", GetToParameterName("DespatchDate"), Constants.EmptyDateValue)
       End Get
       Set(ByVal value As DateTime)
-        SetFilter(ViewTableName, "DespatchDate", DbType.DateTime, value, "<=", "Despatch Date <= " & value.ToShortDateString, GetFromParameterName("DespatchDate"))
+        SetFilter(ViewTableName, "DespatchDate", DbType.DateTime, value, "<=", "Despatch Date <= " & value.ToShortDateString, GetToParameterName("DespatchDate"))
       End Set
     End Property
     Public Sub SetEstDepartureDate(ByVal value As DateTime, ByVal description As String, Optional ByVal arithOperator As String = "=")
@@ -521,7 +521,7 @@ Partial Public Class ReportDataFactory
         Return GetFilterValue(Of DateTime)(ViewTableName, "EstDepartureDate", GetToParameterName("EstDepartureDate"), Constants.EmptyDateValue)
       End Get
       Set(ByVal value As DateTime)
-        SetFilter(ViewTableName, "EstDepartureDate", DbType.DateTime, value, "<=", "Est Departure Date <= " & value.ToShortDateString, GetFromParameterName("EstDepartureDate"))
+        SetFilter(ViewTableName, "EstDepartureDate", DbType.DateTime, value, "<=", "Est Departure Date <= " & value.ToShortDateString, GetToParameterName("EstDepartureDate"))
       End Set
     End Property
     Public Sub SetMarketDescription(ByVal value As String, ByVal description As String, Optional ByVal arithOperator As String = "=")

@@ -341,8 +341,7 @@ Partial Public Class ReportDataFactory
         where = " WHERE PalletID > 0"
       End If
     End If
-    ' Any failure during the query or market filtering returns Nothing instead of throwing, so
-    ' callers must handle Nothing.
+    ' Any failure during the query or market filtering is passed on to the caller.
     Try
       Using cmd As DbCommand = Data.CreateCommand(sysArgs, transaction, args, selectText, where, groupBy, orderBy)
         Dim outputTable = Data.ExecuteDataTable(sysArgs, transaction, cmd)
@@ -353,7 +352,7 @@ Partial Public Class ReportDataFactory
         End If
       End Using
     Catch ex As Exception
-      Return Nothing
+      Throw
     End Try
   End Function
 

@@ -313,7 +313,7 @@ Partial Public Class ReportDataFactory : Implements IReportDataFactory
             End Get
             Set(ByVal value As Date)
                 ' The upper bound is inclusive.
-                Me.SetFilter(ViewTableName, "SeedingDate", DbType.DateTime, value, "<=", "Seeding Date <= " & value.ToShortDateString, MyBase.GetFromParameterName("SeedingDate"))
+                Me.SetFilter(ViewTableName, "SeedingDate", DbType.DateTime, value, "<=", "Seeding Date <= " & value.ToShortDateString, MyBase.GetToParameterName("SeedingDate"))
             End Set
         End Property
 
@@ -437,7 +437,7 @@ Partial Public Class ReportDataFactory : Implements IReportDataFactory
             End Get
             Set(ByVal value As Date)
                 ' The upper bound is inclusive.
-                Me.SetFilter(ViewTableName, "GerminationDate", DbType.DateTime, value, "<=", "Germination Date <= " & value.ToShortDateString, MyBase.GetFromParameterName("GerminationDate"))
+                Me.SetFilter(ViewTableName, "GerminationDate", DbType.DateTime, value, "<=", "Germination Date <= " & value.ToShortDateString, MyBase.GetToParameterName("GerminationDate"))
             End Set
         End Property
 
@@ -582,7 +582,7 @@ Partial Public Class ReportDataFactory : Implements IReportDataFactory
                 Return Me.GetFilterValue(Of Date)(ViewTableName, "PlantedDate", MyBase.GetToParameterName("PlantedDate"), Constants.EmptyDateValue)
             End Get
             Set(ByVal value As Date)
-                Me.SetFilter(ViewTableName, "PlantedDate", DbType.DateTime, value, "<=", "Planted Date <= " & value.ToShortDateString, MyBase.GetFromParameterName("PlantedDate"))
+                Me.SetFilter(ViewTableName, "PlantedDate", DbType.DateTime, value, "<=", "Planted Date <= " & value.ToShortDateString, MyBase.GetToParameterName("PlantedDate"))
             End Set
         End Property
 
@@ -643,7 +643,7 @@ Partial Public Class ReportDataFactory : Implements IReportDataFactory
                 Return Me.GetFilterValue(Of Date)(ViewTableName, "EndDate", MyBase.GetToParameterName("EndDate"), Constants.EmptyDateValue)
             End Get
             Set(ByVal value As Date)
-                Me.SetFilter(ViewTableName, "EndDate", DbType.DateTime, value, "<=", "End Date <= " & value.ToShortDateString, MyBase.GetFromParameterName("EndDate"))
+                Me.SetFilter(ViewTableName, "EndDate", DbType.DateTime, value, "<=", "End Date <= " & value.ToShortDateString, MyBase.GetToParameterName("EndDate"))
             End Set
         End Property
 

@@ -118,8 +118,7 @@ Partial Public Class ReportDataFactory
             selectSql = selectSql.Replace("vw_DeliveryDocket", "vw_DeliveryDocketAllocated")
             ' The WHERE text is rewritten as well, because it may name the view.
             whereSql = whereSql.Replace("vw_DeliveryDocket", "vw_DeliveryDocketAllocated")
-        End If
-        If Registry.AppReg(sysArgs).ShowOriginalPallets = True Then
+        ElseIf Registry.AppReg(sysArgs).ShowOriginalPallets = True Then
             selectSql = selectSql.Replace("vw_DeliveryDocket", "vw_DeliveryDocketOriginals")
             whereSql = whereSql.Replace("vw_DeliveryDocket", "vw_DeliveryDocketOriginals")
         End If

@@ -202,15 +202,15 @@ Partial Public Class ReportDataFactory
                 End Try
 
                 ' Pallet-level rows collapse to one row per pallet, and the other columns come
-                ' from the first row. Kgs is summed after CInt rounds each value: rows of 400.4
-                ' and 300.4 give 700. Quantity becomes 1 so the pallet counts as a single unit,
+                ' from the first row. Kgs is summed without rounding: rows of 400.4
+                ' and 300.4 give 700.8. Quantity becomes 1 so the pallet counts as a single unit,
                 ' and PricePerKg carries the per-unit price.
                 For Each group In groupedRow.GroupBy(Function(dr) dr("PalletNumber"))
 
                     Dim NewRow As DataRow = Report_Data_Same_Pallets.LoadDataRow(group.First.ItemArray, True)
                     'Add the total kgs of the sub group to the kgs of the first item in the group
                     'this will accumulate total kgs in this group
-                    NewRow("Kgs") = group.Sum(Function(dr) CInt(dr("Kgs")))
+                    NewRow("Kgs") = group.Sum(Function(dr) CDec(dr("Kgs")))
                     NewRow("PricePerKg") = group.First()("PricePerUnit")
                     NewRow("Quantity") = 1
 

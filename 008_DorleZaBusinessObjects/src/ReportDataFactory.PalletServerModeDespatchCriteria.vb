@@ -657,7 +657,7 @@ Partial Public Class ReportDataFactory
         End Sub
         Public Property CountryOfOriginId(Optional ByVal arithOperator As String = "=") As Int32
             Get
-                Return GetFilterValue("CountryOfOrigin", "CountryOfOriginId", CInt(0))
+                Return GetFilterValue(ViewTableName, "CountryOfOriginId", CInt(0))
             End Get
             Set(ByVal Value As Int32)
                 SetFilter(ViewTableName, "CountryOfOriginId", System.Data.DbType.Int32, Value, arithOperator, "CountryOfOrigin " + arithOperator + " " + Convert.ToString(Value), "CountryOfOriginId")

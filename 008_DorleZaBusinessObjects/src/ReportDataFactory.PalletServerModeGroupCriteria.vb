@@ -547,7 +547,7 @@ Partial Public Class ReportDataFactory
                 filterSummaryDesc = String.Empty
             End If
 
-            SetFilter(ViewTableName, "ProductGroupId", DbType.Int32, values, "=", filterSummaryDesc, "ProductGroupId")
+            SetFilter(ViewTableName, FieldNames.ProductGroupId, DbType.Int32, values, "=", filterSummaryDesc, "ProductGroupId")
 
         End Sub
 
@@ -568,7 +568,7 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Overloads Property PackProductGroupId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)("PackProductGroup", FieldNames.PackProductGroupId, 0)
+                Return GetFilterValue(Of Integer)(ViewTableName, FieldNames.PackProductGroupId, 0)
             End Get
             Set(value As Integer)
                 SetFilter(ViewTableName, FieldNames.PackProductGroupId, DbType.Int32, value, arithOperator, "PackProductGroup " & arithOperator & " " & Convert.ToString(value), "PackProductGroupId")

@@ -251,7 +251,7 @@ Partial Public Class ReportDataFactory
     End Sub
 
     Private Shared Function ApplyMarketFilter(sysArgs As ISystemArguments, marketIds As List(Of Integer), reportDt As DataTable, palletIdFieldName As String) As DataTable
-        Dim result As New DataTable
+        Dim result As DataTable = reportDt
 
         ' Pallet rows whose UserDefined is 2 are ignored. Market membership is read as of the
         ' current time, and each pallet is listed once.
@@ -320,21 +320,20 @@ Partial Public Class ReportDataFactory
         End If
 
         If addImportDetails Then
-            extraDisplayFields = ",[ImportedFromFile],[ImportFileName]"
+            extraDisplayFields += ",[ImportedFromFile],[ImportFileName]"
         End If
 
         If enableFacilityOnOrderline Then
             extraDisplayFields += ",[OrderlineFacilityCode], [OrderlineFacilityDescription]"
         End If
 
-        ' The global temp table is created only when it does not already exist. Later calls, from
-        ' this or any other session, reuse it while it lives rather than refreshing it, so its
-        ' rows reflect vw_DespatchPackBatchSummary at creation time. The index keys match the join
+        ' The session's temp table is dropped if present and rebuilt on every call, so its rows
+        ' reflect vw_DespatchPackBatchSummary at the time of the report. The index keys match the join
         ' columns below, and PackWeight is included so the join needs no lookups.
-        Dim DispatchTempTable = "IF NOT EXISTS (SELECT * FROM tempdb.dbo.sysobjects WHERE id = OBJECT_ID(N'tempdb..##tmp_DispatchBatchDetails') AND type in (N'U'))
+        Dim DispatchTempTable = "IF OBJECT_ID(N'tempdb..#tmp_DispatchBatchDetails') IS NOT NULL DROP TABLE #tmp_DispatchBatchDetails
             BEGIN
-            SELECT *  INTO ##tmp_DispatchBatchDetails FROM vw_DespatchPackBatchSummary
-            CREATE NONCLUSTERED INDEX [DespatchBatchIndex] ON ##tmp_DispatchBatchDetails
+            SELECT *  INTO #tmp_DispatchBatchDetails FROM vw_DespatchPackBatchSummary
+            CREATE NONCLUSTERED INDEX [DespatchBatchIndex] ON #tmp_DispatchBatchDetails
             (
             	[DespatchID], [BatchId], [ProductId], [DispatchedOrderLineId]
             ) 
@@ -351,14 +350,14 @@ Partial Public Class ReportDataFactory
             "[CustomerDescription],[CustomerID],[OrderID],[VarietyId]," & viewName & ".[ProductId],[ProduceId],[ProduceCode],[ProduceDescription],[VarietyCode],[VarietyDescription],[HandlingUnitCode],[HandlingUnitDescription]," &
             "[GradeCode],[GradeDescription],[CustomerGroupCode],[CustomerGroupDescription],[GradeId],[HandlingUnitId],[CustomerGroupID]," & viewName & ".[BatchId],[BatchCode],[PlantingId],[PlantingCode],[SupplierId]," &
             "[SupplierCode],[SupplierDescription],[Quantity],[OrderNumber],[PONumber],[Invoiced],[Sent To Accounts],[Account Paid],[Priced],[TCEs],[HarvestDate],[IndicativePricePerUnit],[SalesModifierRate]," &
-            "[OrderedQuantity],[IndicativeRevenue],[SpecWeight],[TotalKg],CASE WHEN UseTmpTableWeight = 1 THEN ##tmp_DispatchBatchDetails.PackWeight ELSE [ActualTotalKgs] END AS [ActualTotalKgs],[ProductSizeId]," &
+            "[OrderedQuantity],[IndicativeRevenue],[SpecWeight],[TotalKg],CASE WHEN UseTmpTableWeight = 1 THEN #tmp_DispatchBatchDetails.PackWeight ELSE [ActualTotalKgs] END AS [ActualTotalKgs],[ProductSizeId]," &
             "[ProductSizeCode],[ProductSizeDescription],[SupplierMarketerCode],[SupplierMarketerDescription],[SeasonCode],[SupplierModuleCode],[SupplierModuleDescription],[ExternalProductCode]," &
             "[ExternalProductBarCode],[LabelProductText],[ProductColourCode],[ProductColourDescription],[RequiredDate],[MarketerCode],[MarketerDescription],[PackTypeCode]," &
-            "[PackTypeDescription],[OrderUnitTypeID],[OrderUnitTypeCode],[ProductTCE]" & extraDisplayFields & " FROM " & viewName & String.Format("LEFT OUTER JOIN ##tmp_DispatchBatchDetails ON 
-            {0}.DespatchID = ##tmp_DispatchBatchDetails.DespatchID AND 
-            {0}.BatchId = ##tmp_DispatchBatchDetails.BatchId AND
-            {0}.ProductId = ##tmp_DispatchBatchDetails.ProductId AND 
-            {0}.OrderLineID = ##tmp_DispatchBatchDetails.DispatchedOrderLineId", viewName)
+            "[PackTypeDescription],[OrderUnitTypeID],[OrderUnitTypeCode],[ProductTCE]" & extraDisplayFields & " FROM " & viewName & String.Format("LEFT OUTER JOIN #tmp_DispatchBatchDetails ON 
+            {0}.DespatchID = #tmp_DispatchBatchDetails.DespatchID AND 
+            {0}.BatchId = #tmp_DispatchBatchDetails.BatchId AND
+            {0}.ProductId = #tmp_DispatchBatchDetails.ProductId AND 
+            {0}.OrderLineID = #tmp_DispatchBatchDetails.DispatchedOrderLineId", viewName)
         selectList = ""
         groupByList = ""
         whereList = Torvovia.Core.Data.CreateWhereFromArrayList(args)

@@ -354,7 +354,7 @@ Partial Public Class ReportDataFactory
             ",CASE WHEN CAST(AccountPaid AS BIT) = 0 THEN 'N' ELSE 'Y' END AS Paid FROM dbo.vw_DetailedSalesPivotReport"
 
         Dim orderBy As String = ""
-        Dim groupBy As String = "GROUP BY CustomerDescription, DespatchDate, UnitPrice, IndicativePricePerUnit, GradeDescription, PONumber, ProductDescription, SupplierDescription, SupplierModuleCode, VarietyDescription, Priced, AccountPaid"
+        Dim groupBy As String = "GROUP BY CustomerDescription, DespatchDate, UnitPrice, IndicativePricePerUnit, GradeDescription, PONumber, ProductDescription, SupplierDescription, SupplierModuleCode, VarietyDescription, [Order Supplier Module], Priced, AccountPaid"
 
         ' baseargs is the report args object and querryargs is the object that will be used for the actual sql 
         ' . If detail view is not checked then a summary view is used

@@ -104,19 +104,21 @@ Partial Public Class ReportDataFactory
         Dim sql As String = "SELECT PackedOnDate, HarvestDate, SpecWeight, OrderedQuantity, OrderedKgs, InstoreQuantity, InstoreKgs, GradeCode, GradeDescription, HandlingUnitCode, HandlingUnitDescription, ProductId, ProductCode, ProductDescription, PackTypeCode, PackTypeDescription, ProductSizeCode, ProductSizeDescription, ProductColourCode, ProductColourDescription, VarietyCode, VarietyDescription, PickingMethodCode, PickingMethodDescription, ProduceCode, ProduceDescription, BrandCode, BrandDescription, FacilityId, FacilityCode, FacilityDescription, OrderSupplierModule FROM dbo.vw_OrderReconciliation"
         Dim orderBy As String = ""
         Dim groupBy As String = ""
-        Dim where As String = CreateWhereFromArrayList(args)
+        Dim where As String
         Dim data As DataTable
 
 
-        ' The where text was built before this renaming, so the renaming affects only what
-        ' CreateCommand reads from args itself.
+        ' The where text is built after this renaming, so it filters on the selected view.
         For Each member As Torvovia.Core.FilterParameter In args.FilterParameters
 
             If member.TableName = "vw_OrderReconciliationOrderData" Then
                 member.TableName = "vw_OrderReconciliation"
+                If member.FieldName = "SourceFacilityId" Then member.FieldName = "FacilityId"
             End If
 
         Next
+
+        where = CreateWhereFromArrayList(args)
 
         Using cmd As DbCommand = CreateCommand(sysArgs, transaction, args, sql, where, orderBy, groupBy)
 

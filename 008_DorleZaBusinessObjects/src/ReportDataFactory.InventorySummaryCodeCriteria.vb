@@ -198,10 +198,13 @@ Partial Public Class ReportDataFactory
                 Return GetCustomFilterValue(Of Boolean)("ShowDeliveryInformation", False)
             End Get
             Set(ByVal value As Boolean)
-                ' Only True is stored. Assigning False makes no call, so a True stored earlier is
-                ' left as it is, and the getter returns False only when no custom filter is
-                ' stored.
-                If value Then SetCustomFilter("ShowDeliveryInformation", value, "Show Delivery Information")
+                ' Only True is stored. Assigning False removes a True stored earlier, so the getter
+                ' falls back to False and the printed criteria do not list the option.
+                If value Then
+                    SetCustomFilter("ShowDeliveryInformation", value, "Show Delivery Information")
+                Else
+                    RemoveFilter(String.Empty, "ShowDeliveryInformation")
+                End If
             End Set
         End Property
 

@@ -222,8 +222,7 @@ Partial Public Class ReportDataFactory
         <DisplayName("Order Size Match")>
         Property MismatchType As Integer
             Get
-                GetFilterValue(Of Integer)(ViewTableName,
-                                           ViewTableName,
+                Return GetFilterValue(Of Integer)(ViewTableName,
                                            "OrderSizeMatch",
                                            0)
             End Get

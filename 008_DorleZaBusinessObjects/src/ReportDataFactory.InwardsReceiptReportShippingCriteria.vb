@@ -485,10 +485,12 @@ Partial Public Class ReportDataFactory : Implements IReportDataFactory
             End Get
             Set(value As Boolean)
                 ' Only True is recorded. With no entry, the getter falls back to False, so an
-                ' unset option and an explicit False read the same. Assigning False here does not
-                ' remove a True that was set earlier.
+                ' unset option and an explicit False read the same. Assigning False removes a
+                ' True that was set earlier.
                 If value Then
                     Me.SetCustomFilter("ShowDetail", value, "Show Detail")
+                Else
+                    Me.RemoveFilter(String.Empty, "ShowDetail")
                 End If
             End Set
         End Property

@@ -450,7 +450,7 @@ Partial Public Class ReportDataFactory
         End Sub
 
         Public Sub SetInwardsReceiptId(value As Integer, description As String, Optional ByVal arithOperator As String = "=")
-            Me.SetFilter("Pallet", "InwardsReceiptId", System.Data.DbType.Int32, value, arithOperator, "InwardsReceipt" & arithOperator & " " & description, "InwardsReceiptId")
+            Me.SetFilter("Pallet", "SupplierInwardsReceiptId", System.Data.DbType.Int32, value, arithOperator, "InwardsReceipt" & arithOperator & " " & description, "SupplierInwardsReceiptId")
         End Sub
 
         ''' <summary>

@@ -323,7 +323,7 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Sub SetPackVarietyId(ByVal value As Integer, ByVal description As String, Optional arithOperator As String = "=")
             SetFilter(tableName:="cte_ProductDetails_1",
-                    FieldName:="PackVarietyId",
+                    FieldName:="VarietyId",
                     dataType:=DbType.Int32,
                     Value:=value,
                     arithOperator:=arithOperator,
@@ -341,7 +341,7 @@ Partial Public Class ReportDataFactory
             End Get
             Set(value As Integer)
                 SetFilter(tableName:="cte_ProductDetails_1",
-                            FieldName:="PackVarietyId",
+                            FieldName:="VarietyId",
                             dataType:=DbType.Int32,
                             Value:=value,
                             arithOperator:=arithOperator,
@@ -385,10 +385,11 @@ Partial Public Class ReportDataFactory
             Set(value As List(Of Object))
                 ' No description is stored. SetPackVarietyIds supplies readable text.
                 SetFilter(tableName:="cte_ProductDetails_1",
-                            FieldName:="PackVarietyId",
+                            FieldName:="VarietyId",
                             dataType:=DbType.Int32,
                             Value:=value,
-                            arithOperator:="=")
+                            arithOperator:="=",
+                            parameterName:="PackVarietyId")
             End Set
         End Property
 
@@ -422,7 +423,7 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Sub SetPackGradeId(ByVal value As Integer, ByVal description As String, Optional arithOperator As String = "=")
             SetFilter(tableName:="cte_ProductDetails_1",
-                    FieldName:="PackGradeId",
+                    FieldName:="GradeId",
                     dataType:=DbType.Int32,
                     Value:=value,
                     arithOperator:=arithOperator,
@@ -440,7 +441,7 @@ Partial Public Class ReportDataFactory
             End Get
             Set(value As Integer)
                 SetFilter(tableName:="cte_ProductDetails_1",
-                            FieldName:="PackGradeId",
+                            FieldName:="GradeId",
                             dataType:=DbType.Int32,
                             Value:=value,
                             arithOperator:=arithOperator,
@@ -484,10 +485,11 @@ Partial Public Class ReportDataFactory
             Set(value As List(Of Object))
                 ' No description is stored. SetPackGradeIds supplies readable text.
                 SetFilter(tableName:="cte_ProductDetails_1",
-                            FieldName:="PackGradeId",
+                            FieldName:="GradeId",
                             dataType:=DbType.Int32,
                             Value:=value,
-                            arithOperator:="=")
+                            arithOperator:="=",
+                            parameterName:="PackGradeId")
             End Set
         End Property
 
@@ -521,7 +523,7 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Sub SetPackProduceId(ByVal value As Integer, ByVal description As String, Optional arithOperator As String = "=")
             SetFilter(tableName:="cte_ProductDetails_1",
-                    FieldName:="PackProduceId",
+                    FieldName:="ProduceId",
                     dataType:=DbType.Int32,
                     Value:=value,
                     arithOperator:=arithOperator,
@@ -539,7 +541,7 @@ Partial Public Class ReportDataFactory
             End Get
             Set(value As Integer)
                 SetFilter(tableName:="cte_ProductDetails_1",
-                            FieldName:="PackProduceId",
+                            FieldName:="ProduceId",
                             dataType:=DbType.Int32,
                             Value:=value,
                             arithOperator:=arithOperator,
@@ -583,10 +585,11 @@ Partial Public Class ReportDataFactory
             Set(value As List(Of Object))
                 ' No description is stored. SetPackProduceIds supplies readable text.
                 SetFilter(tableName:="cte_ProductDetails_1",
-                            FieldName:="PackProduceId",
+                            FieldName:="ProduceId",
                             dataType:=DbType.Int32,
                             Value:=value,
-                            arithOperator:="=")
+                            arithOperator:="=",
+                            parameterName:="PackProduceId")
             End Set
         End Property
 
@@ -940,7 +943,7 @@ Partial Public Class ReportDataFactory
         Public Property PackProductColourId(Optional arithOperator As String = "=") As Integer
             Get
                 Return GetFilterValue(Of Integer)(tableName:="cte_ProductDetails_1",
-                                            parameterName:="ProductColourId", ifNull:=Nothing)
+                                            parameterName:="PackProductColourId", ifNull:=Nothing)
             End Get
             Set(value As Integer)
                 SetFilter("cte_ProductDetails_1", "ProductColourId", Global.System.Data.DbType.Int32,

@@ -25,11 +25,11 @@ Partial Public Class ReportDataFactory
         Public Property PackProductColourIds() As List(Of Object)
             Set(value As List(Of Object))
                 SetFilter("cte_ProductDetails_1", "ProductColourId", Global.System.Data.DbType.Int32,
-                    value, "=")
+                    value, "=", parameterName:="PackProductColourId")
             End Set
             Get
                 'product colour ID
-                Dim filterParamter = GetFilterParameter("ProductColourId")
+                Dim filterParamter = GetFilterParameter("PackProductColourId")
                 ' When no filter is set, this returns an empty list and never Nothing, so
                 ' callers can iterate without a null check.
                 If filterParamter Is Nothing Then Return New List(Of Object)
@@ -75,7 +75,7 @@ Partial Public Class ReportDataFactory
 #Region "Product Attribute: Brand"
 
         Public Sub SetPackBrandId(value As Integer, description As String, Optional arithOperator As String = "=")
-            SetFilter("cte_ProductDetails_1", "PackBrandId", Global.System.Data.DbType.Int32, value, arithOperator, "Pack Brand" & arithOperator & " " & description, "PackBrandId")
+            SetFilter("cte_ProductDetails_1", "BrandId", Global.System.Data.DbType.Int32, value, arithOperator, "Pack Brand" & arithOperator & " " & description, "PackBrandId")
         End Sub
         ''' <summary>
         ''' The getter ignores arithOperator, so the operator used when setting cannot be read
@@ -88,7 +88,7 @@ Partial Public Class ReportDataFactory
                 Return GetFilterValue(Of Integer)("cte_ProductDetails_1", "PackBrandId", 0)
             End Get
             Set(value As Integer)
-                SetFilter("cte_ProductDetails_1", "PackBrandId", Global.System.Data.DbType.Int32, value, arithOperator, "Pack Brand " + arithOperator + " " + Convert.ToString(value), "PackBrandId")
+                SetFilter("cte_ProductDetails_1", "BrandId", Global.System.Data.DbType.Int32, value, arithOperator, "Pack Brand " + arithOperator + " " + Convert.ToString(value), "PackBrandId")
             End Set
         End Property
         Public ReadOnly Property PackBrand_DataSource() As Global.System.Data.DataTable
@@ -101,7 +101,7 @@ Partial Public Class ReportDataFactory
         Public Property PackBrandIds() As List(Of Object)
             Set(value As List(Of Object))
                 SetFilter("cte_ProductDetails_1", "BrandId", Global.System.Data.DbType.Int32,
-                    value, "=")
+                    value, "=", parameterName:="PackBrandId")
             End Set
             Get
                 'pack brand ID
@@ -138,14 +138,14 @@ Partial Public Class ReportDataFactory
 #Region "Product Attribute: Batch"
 
         Public Sub SetPackBatchId(value As Integer, description As String, Optional arithOperator As String = "=")
-            SetFilter("Pallet", "PackBatchId", Global.System.Data.DbType.Int32, value, arithOperator, "Pack Batch" & arithOperator & " " & description, "PackBatchId")
+            SetFilter("Pallet", "BatchId", Global.System.Data.DbType.Int32, value, arithOperator, "Pack Batch" & arithOperator & " " & description, "PackBatchId")
         End Sub
         Public Property PackBatchId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)("cte_ProductDetails_1", "PackBatchId", 0)
+                Return GetFilterValue(Of Integer)("Pallet", "PackBatchId", 0)
             End Get
             Set(value As Integer)
-                SetFilter("cte_ProductDetails_1", "PackBatchId", Global.System.Data.DbType.Int32, value, arithOperator, "Pack Batch " + arithOperator + " " + Convert.ToString(value), "PackBatchId")
+                SetFilter("Pallet", "BatchId", Global.System.Data.DbType.Int32, value, arithOperator, "Pack Batch " + arithOperator + " " + Convert.ToString(value), "PackBatchId")
             End Set
         End Property
         Public ReadOnly Property PackBatch_DataSource() As Global.System.Data.DataTable
@@ -158,7 +158,7 @@ Partial Public Class ReportDataFactory
         Public Property PackBatchIds() As List(Of Object)
             Set(value As List(Of Object))
                 SetFilter("Pallet", "BatchId", Global.System.Data.DbType.Int32,
-                    value, "=")
+                    value, "=", parameterName:="PackBatchId")
             End Set
             Get
                 'pack batch ID

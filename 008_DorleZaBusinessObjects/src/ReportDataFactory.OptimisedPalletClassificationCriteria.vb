@@ -237,7 +237,7 @@ Partial Public Class ReportDataFactory
       Dim description As String
       If codes IsNot Nothing Then
         description = String.Join(", ", codes)
-        If Len(description) > 0 Then description = String.Format("Sub Variety = ({0})", description)
+        If Len(description) > 0 Then description = String.Format("Sub Variety Group = ({0})", description)
       Else
         description = String.Empty
       End If
@@ -319,7 +319,7 @@ Partial Public Class ReportDataFactory
         End If
       End Get
       Set(ByVal value As List(Of Object))
-        Me.SetFilter("GrowingMethod_1", "GrowingMethodId", DbType.Int32, value, "=")
+        Me.SetFilter("GrowingMethod_1", "GrowingMethodId", DbType.Int32, value, "=", Nothing, "PlantingGrowingMethodId")
       End Set
     End Property
 
@@ -421,7 +421,7 @@ Partial Public Class ReportDataFactory
         End If
       End Get
       Set(ByVal value As List(Of Object))
-        Me.SetFilter("cte_ProductDetails_1", FieldNames.ItemBrandId, DbType.Int32, value, "=")
+        Me.SetFilter("cte_ProductDetails_1", FieldNames.ItemBrandId, DbType.Int32, value, "=", Nothing, FieldNames.PackItemBrandId)
       End Set
     End Property
     Public Sub SetPackItemBrandIds(ByVal values As List(Of Object), ByVal codes As List(Of Object))
@@ -530,7 +530,7 @@ Partial Public Class ReportDataFactory
         End If
       End Get
       Set(ByVal value As List(Of Object))
-        Me.SetFilter("cte_ProductDetails_1", FieldNames.CountryOfOriginId, DbType.Int32, value, "=")
+        Me.SetFilter("cte_ProductDetails_1", FieldNames.CountryOfOriginId, DbType.Int32, value, "=", Nothing, FieldNames.PackCountryOfOriginId)
       End Set
     End Property
     Public Sub SetPackCountryOfOriginIds(ByVal values As List(Of Object), ByVal codes As List(Of Object))
@@ -610,7 +610,7 @@ Partial Public Class ReportDataFactory
     End Sub
     Public Property PackProductGroupId(Optional ByVal arithOperator As String = "=") As Integer
       Get
-        Return Me.GetFilterValue(Of Integer)("PackProductGroup", FieldNames.PackProductGroupId, 0)
+        Return Me.GetFilterValue(Of Integer)("cte_ProductDetails_1", FieldNames.PackProductGroupId, 0)
       End Get
       Set(ByVal value As Integer)
         Me.SetFilter("cte_ProductDetails_1", FieldNames.PackProductGroupId, DbType.Int32, value, arithOperator,
@@ -640,7 +640,7 @@ Partial Public Class ReportDataFactory
         End If
       End Get
       Set(ByVal value As List(Of Object))
-        Me.SetFilter("cte_ProductDetails_1", FieldNames.ProductGroupId, DbType.Int32, value, "=")
+        Me.SetFilter("cte_ProductDetails_1", FieldNames.ProductGroupId, DbType.Int32, value, "=", Nothing, FieldNames.PackProductGroupId)
       End Set
     End Property
     Public Sub SetPackProductGroupIds(ByVal values As List(Of Object), ByVal codes As List(Of Object))

@@ -342,6 +342,7 @@ Partial Public Class ReportDataFactory
               whereInvoices = String.Format("  where PackrunId in (SELECT PackrunId FROM vw_InvoiceReport {0})", whereCriteria)
               cmd = Data.CreateCommand(sysArgs, transaction, args.FilterParameters, "select * from vw_InwardsBinsforInvoice", whereInvoices, " Order By PackrunID,ProductDescription")
               Dim dt2 As DataTable = Data.ExecuteDataTable(sysArgs, transaction, cmd)
+              cmd.Dispose()
               ' A DataTable can belong to only one DataSet, so it must leave the set
               ' ExecuteDataTable put it in before Tables.Add accepts it; Add throws
               ' ArgumentException otherwise.
@@ -357,6 +358,7 @@ Partial Public Class ReportDataFactory
               cmd = Data.CreateCommand(sysArgs, transaction, args.FilterParameters, "select * from [vw_PackedProductforInvoiceReport]", whereInvoices, " Order By GrowerPaymentId,PaymentMethodDescription,ProductDescription")
 
               Dim dt3 As DataTable = Data.ExecuteDataTable(sysArgs, transaction, cmd)
+              cmd.Dispose()
               dt3.DataSet.Tables.Remove(dt3)
               dt1.DataSet.Tables.Add(dt3)
               dt1.DataSet.Tables(2).TableName = "vw_PackedProductforInvoiceReport"
@@ -365,6 +367,7 @@ Partial Public Class ReportDataFactory
               cmd = Data.CreateCommand(sysArgs, transaction, args.FilterParameters, "select * from [vw_GrowerPaymentDeductions]", whereInvoices, " Order By GrowerPaymentId,DeductionTypeDescription")
 
               Dim dt4 As DataTable = Data.ExecuteDataTable(sysArgs, transaction, cmd)
+              cmd.Dispose()
               dt4.DataSet.Tables.Remove(dt4)
               dt1.DataSet.Tables.Add(dt4)
               dt1.DataSet.Tables(3).TableName = "vw_GrowerPaymentDeductions"
@@ -399,6 +402,7 @@ Partial Public Class ReportDataFactory
               whereInvoices = String.Format("  where PackrunId in (SELECT PackrunId FROM vw_InvoiceReport {0})", whereCriteria)
               cmd = Data.CreateCommand(sysArgs, transaction, args.FilterParameters, "select * from vw_InwardsBinsforInvoice", whereInvoices, " Order By PackrunID,ProductDescription")
               Dim dt2 As DataTable = Data.ExecuteDataTable(sysArgs, transaction, cmd)
+              cmd.Dispose()
               ' The table must leave its original DataSet before Add, or Add throws.
               dt2.DataSet.Tables.Remove(dt2)
               dt1.DataSet.Tables.Add(dt2)
@@ -408,6 +412,7 @@ Partial Public Class ReportDataFactory
               cmd = Data.CreateCommand(sysArgs, transaction, args.FilterParameters, "select * from [vw_PackedProductforInvoiceReport]", whereInvoices, " Order By GrowerPaymentId,PaymentMethodDescription,ProductDescription")
 
               Dim dt3 As DataTable = Data.ExecuteDataTable(sysArgs, transaction, cmd)
+              cmd.Dispose()
               dt3.DataSet.Tables.Remove(dt3)
               dt1.DataSet.Tables.Add(dt3)
               dt1.DataSet.Tables(2).TableName = "vw_PackedProductforInvoiceReport"
@@ -416,6 +421,7 @@ Partial Public Class ReportDataFactory
               cmd = Data.CreateCommand(sysArgs, transaction, args.FilterParameters, "select * from [vw_GrowerPaymentDeductions]", whereInvoices, " Order By GrowerPaymentId,DeductionTypeDescription")
 
               Dim dt4 As DataTable = Data.ExecuteDataTable(sysArgs, transaction, cmd)
+              cmd.Dispose()
               dt4.DataSet.Tables.Remove(dt4)
               dt1.DataSet.Tables.Add(dt4)
               dt1.DataSet.Tables(3).TableName = "vw_GrowerPaymentDeductions"

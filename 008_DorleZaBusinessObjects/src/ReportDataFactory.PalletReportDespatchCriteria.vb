@@ -595,7 +595,7 @@ Partial Public Class ReportDataFactory
                 End Try
             End Get
             Set(ByVal value As Date)
-                SetFilter(ViewTableName, "ReceiptedDate", DbType.DateTime, value, ">=", "Order Date >= " & value.ToShortDateString, GetFromParameterName("ReceiptedDate"))
+                SetFilter(ViewTableName, "ReceiptedDate", DbType.DateTime, value, ">=", "Receipted Date >= " & value.ToShortDateString, GetFromParameterName("ReceiptedDate"))
             End Set
         End Property
 
@@ -615,7 +615,7 @@ Partial Public Class ReportDataFactory
                 End Try
             End Get
             Set(ByVal value As Date)
-                SetFilter(ViewTableName, "ReceiptedDate", DbType.DateTime, value, "<=", "Order Date <= " & value.ToShortDateString, GetToParameterName("ReceiptedDate"))
+                SetFilter(ViewTableName, "ReceiptedDate", DbType.DateTime, value, "<=", "Receipted Date <= " & value.ToShortDateString, GetToParameterName("ReceiptedDate"))
             End Set
         End Property
 

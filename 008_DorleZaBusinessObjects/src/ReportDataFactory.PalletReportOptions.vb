@@ -140,10 +140,10 @@ Partial Public Class ReportDataFactory
         ''' </summary>
         Public Property PickerGroupId(Optional arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)(ViewTableName, "PickerId", 0)
+                Return GetFilterValue(Of Integer)(ViewTableName, "PickerGroupId", 0)
             End Get
             Set(value As Integer)
-                SetFilter(ViewTableName, "PickerId", DbType.Int32, value, arithOperator, "Picker Group " & arithOperator & " " & Convert.ToString(value), "PickerGroupId")
+                SetFilter(ViewTableName, "PickerGroupId", DbType.Int32, value, arithOperator, "Picker Group " & arithOperator & " " & Convert.ToString(value), "PickerGroupId")
             End Set
         End Property
 

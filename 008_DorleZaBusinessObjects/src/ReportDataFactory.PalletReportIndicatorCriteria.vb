@@ -356,7 +356,7 @@ Partial Public Class ReportDataFactory
             Dim desc As String
             If codes IsNot Nothing Then
                 desc = String.Join(", ", codes)
-                If Len(desc) > 0 Then desc = "Sub Variety = (" & desc & ")"
+                If Len(desc) > 0 Then desc = "Sub Variety Group = (" & desc & ")"
             Else
                 desc = String.Empty
             End If

@@ -47,25 +47,25 @@ Partial Public Class ReportDataFactory
 
         Public Property FromHarvestDate() As Date
             Get
-                ' Harvest bounds use GetFromParameterName("HarvestDate") as the field name itself,
-                ' with no separate parameter name. The getter and setter must keep using the same
-                ' name.
-                Return GetFilterValue(ViewTableName, GetFromParameterName("HarvestDate"), Constants.EmptyDateValue)
+                ' Harvest bounds use the HarvestDate column as the field and
+                ' GetFromParameterName("HarvestDate") as the parameter name. The getter and setter
+                ' must keep using the same name.
+                Return GetFilterValue(ViewTableName, "HarvestDate", GetFromParameterName("HarvestDate"), Constants.EmptyDateValue)
             End Get
             Set(ByVal value As Date)
-                SetFilter(ViewTableName, GetFromParameterName("HarvestDate"), DbType.DateTime, value,
-                          ">=", "Harvest Date >= " & value.ToShortDateString)
+                SetFilter(ViewTableName, "HarvestDate", DbType.DateTime, value,
+                          ">=", "Harvest Date >= " & value.ToShortDateString, GetFromParameterName("HarvestDate"))
             End Set
         End Property
         Public Property ToHarvestDate() As Date
             Get
                 ' Must use the same to-name as the setter below, or the bound reads back as
                 ' Constants.EmptyDateValue.
-                Return GetFilterValue(ViewTableName, GetToParameterName("HarvestDate"), Constants.EmptyDateValue)
+                Return GetFilterValue(ViewTableName, "HarvestDate", GetToParameterName("HarvestDate"), Constants.EmptyDateValue)
             End Get
             Set(ByVal value As Date)
-                SetFilter(ViewTableName, GetToParameterName("HarvestDate"), DbType.DateTime, value,
-                          "<=", "Harvest Date <= " & value.ToShortDateString)
+                SetFilter(ViewTableName, "HarvestDate", DbType.DateTime, value,
+                          "<=", "Harvest Date <= " & value.ToShortDateString, GetToParameterName("HarvestDate"))
             End Set
         End Property
 
@@ -352,12 +352,12 @@ Partial Public Class ReportDataFactory
                 ' The bound is stored under column StartDateTime with the parameter name from
                 ' GetFromParameterName. The getter must pass that same name, or it finds nothing
                 ' and returns Constants.EmptyDateValue.
-                Return GetFilterValue(ViewTableName, "StartDateTime", GetFromParameterName("StartDateTime"), Constants.EmptyDateValue)
+                Return GetFilterValue("vw_BatchSummaryPackout", "StartDateTime", GetFromParameterName("StartDateTime"), Constants.EmptyDateValue)
             End Get
             Set(ByVal value As Date)
                 ' The column goes in as the field and the from-name as the parameter. That is what
                 ' tells the ">=" bound apart from the "<=" bound on the same StartDateTime column.
-                SetFilter(ViewTableName, "StartDateTime", DbType.DateTime, value, ">=",
+                SetFilter("vw_BatchSummaryPackout", "StartDateTime", DbType.DateTime, value, ">=",
                           "Packrun Start Date >= " & value.ToShortDateString, GetFromParameterName("StartDateTime"))
             End Set
         End Property
@@ -365,10 +365,10 @@ Partial Public Class ReportDataFactory
             Get
                 ' Reads the "<=" bound by its to-name. Changing the name here but not in the
                 ' setter makes this return Constants.EmptyDateValue.
-                Return GetFilterValue(ViewTableName, "StartDateTime", GetToParameterName("StartDateTime"), Constants.EmptyDateValue)
+                Return GetFilterValue("vw_BatchSummaryPackout", "StartDateTime", GetToParameterName("StartDateTime"), Constants.EmptyDateValue)
             End Get
             Set(ByVal value As Date)
-                SetFilter(ViewTableName, "StartDateTime", DbType.DateTime, value, "<=",
+                SetFilter("vw_BatchSummaryPackout", "StartDateTime", DbType.DateTime, value, "<=",
                           "Packrun Start Date <= " & value.ToShortDateString, GetToParameterName("StartDateTime"))
             End Set
         End Property

@@ -511,9 +511,12 @@ Partial Public Class ReportDataFactory
                 Return GetCustomFilterValue(Of Boolean)(FieldNames.IncludeNonInvoiced, False)
             End Get
             Set(ByVal value As Boolean)
-                ' Assigning False returns before anything is stored, so it never clears an earlier
-                ' True. The getter passes False as its default.
-                If (Not value) Then Exit Property
+                ' Assigning False removes an earlier True, so the getter falls back to its default
+                ' of False and the printed criteria do not list the option.
+                If (Not value) Then
+                    RemoveFilter(String.Empty, FieldNames.IncludeNonInvoiced)
+                    Exit Property
+                End If
                 SetCustomFilter(FieldNames.IncludeNonInvoiced, value, "Include Non Invoiced")
             End Set
         End Property

@@ -207,7 +207,7 @@ Partial Public Class ReportDataFactory
                     INTO #tmp_SourcePallet
 
 	                FROM Pallet 
-                        INNER JOIN Pallet p 
+                        LEFT OUTER JOIN Pallet p 
                             ON Pallet.SourcePalletId = p.PalletId"
             strSourcePalletJoin = " INNER JOIN #tmp_SourcePallet
                                         ON #tmp_SourcePallet.PalletId = dbo.Pallet.PalletId"

@@ -407,12 +407,13 @@ Partial Public Class ReportDataFactory
 		End Sub
 
 		''' <summary>
-		''' Same list handling as FacilityIds, keyed on "IdentifyingTagId". This field has no
+		''' Same list handling as FacilityIds, keyed on "IdentifyingTagIds", the name that
+		''' CreateWherePackagingTransactionReport takes out and turns into a tag subquery. This field has no
 		''' scalar property or data source in this class.
 		''' </summary>
 		Public Property IdentifyingTagIds As List(Of Object)
 			Get
-				Dim ParameterExists As FilterParameter = GetFilterParameter(ViewTableName, "IdentifyingTagId")
+				Dim ParameterExists As FilterParameter = GetFilterParameter(ViewTableName, "IdentifyingTagIds")
 				If ParameterExists Is Nothing Then
 					Return New List(Of Object)
 				End If
@@ -428,7 +429,7 @@ Partial Public Class ReportDataFactory
 				Return mList
 			End Get
 			Set(ByVal value As List(Of Object))
-				SetFilter(ViewTableName, "IdentifyingTagId", DbType.Int32, value, "=")
+				SetFilter(ViewTableName, "IdentifyingTagIds", DbType.Int32, value, "=")
 			End Set
 		End Property
 

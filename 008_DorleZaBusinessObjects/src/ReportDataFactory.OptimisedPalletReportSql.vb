@@ -156,15 +156,15 @@ Partial Public Class ReportDataFactory
 
             Dim markets As List(Of Market) = New Market(sysArgs).ListAsMarketsByDeletedDate(Now)
 
-            ' With no markets current at this moment, the market tokens are blanked and the
-            ' method returns here. This skips the indicator and @WhereReplace substitutions
-            ' below.
-            If markets.Count = 0 Then selectText = selectText.Replace("@MarketInnerReplace", "").Replace("@MarketOuterReplace", "").Replace("@MarketFromReplace", "") : Exit Sub
+            ' With no markets current at this moment, the market column strings stay empty and
+            ' their tokens are replaced with nothing.
+            If markets.Count > 0 Then
 
-            ' Markets with ID -1 get no column. ToDictionary throws if two markets share an
-            ' ID.
-            Dim marketSelectCriteria = From market In markets Where CInt(market.ID) <> -1 Select New KeyValuePair(Of Integer, String)(market.ID, market.MarketCode)
-            GetMarketColumnInfo(marketSelectCriteria.ToDictionary(Function(x) x.Key, Function(y) y.Value), marketColumnInnerSelect, marketColumnOuterSelect, marketColumnSelect)
+                ' Markets with ID -1 get no column. ToDictionary throws if two markets share an
+                ' ID.
+                Dim marketSelectCriteria = From market In markets Where CInt(market.ID) <> -1 Select New KeyValuePair(Of Integer, String)(market.ID, market.MarketCode)
+                GetMarketColumnInfo(marketSelectCriteria.ToDictionary(Function(x) x.Key, Function(y) y.Value), marketColumnInnerSelect, marketColumnOuterSelect, marketColumnSelect)
+            End If
 
         ElseIf showPalletIndicators Then
             'Get the Columns for the PalletIndicatorType

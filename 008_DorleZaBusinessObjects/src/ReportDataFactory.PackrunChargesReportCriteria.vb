@@ -357,7 +357,7 @@ Partial Public Class ReportDataFactory
 
         Public Property TypeId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                Return GetFilterValue(Of Integer)(ViewTableName, "ThroughputTypeId", Nothing)
+                Return GetFilterValue(Of Integer)(ViewTableName, "TypeId", Nothing)
             End Get
             Set(value As Integer)
                 SetFilter(ViewTableName, "ThroughputTypeId", DbType.Int32, value, arithOperator, "Type " & arithOperator & " " & Convert.ToString(value), "TypeId")

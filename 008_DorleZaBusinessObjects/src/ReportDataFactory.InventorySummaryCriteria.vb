@@ -213,9 +213,9 @@ Partial Public Class ReportDataFactory
                     Case Torvovia.Core.Data.YesNoAnyState.Any
                         oDisplayValue = "Both"
                     Case Torvovia.Core.Data.YesNoAnyState.Yes
-                        oDisplayValue = "Outwards Only"
-                    Case Torvovia.Core.Data.YesNoAnyState.No
                         oDisplayValue = "Inwards Only"
+                    Case Torvovia.Core.Data.YesNoAnyState.No
+                        oDisplayValue = "Outwards Only"
                     Case Else
                         ' A value outside the three named members is described by its number.
                         oDisplayValue = Convert.ToString(CInt(value))

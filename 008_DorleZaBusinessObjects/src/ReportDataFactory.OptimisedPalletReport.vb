@@ -488,7 +488,7 @@ Partial Public Class ReportDataFactory
             Set(ByVal value As Date)
                 ' The lower receipted bound uses the derived from-name, so it does not overwrite a
                 ' plain ReceiptedDate filter.
-                SetFilter("dbo.InwardsReceipt", "ReceiptedDate", DbType.DateTime, value, ">=", "Order Date >= " & value.ToShortDateString, GetFromParameterName("ReceiptedDate"))
+                SetFilter("dbo.InwardsReceipt", "ReceiptedDate", DbType.DateTime, value, ">=", "Receipted Date >= " & value.ToShortDateString, GetFromParameterName("ReceiptedDate"))
             End Set
         End Property
     End Class

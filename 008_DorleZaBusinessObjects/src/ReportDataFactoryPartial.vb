@@ -217,7 +217,7 @@ Partial Public Class ReportDataFactory
             End Get
             Set(ByVal value As List(Of Object))
                 'Set the filter using the parameters
-                Me.SetFilter("Facility", "FacilityId", DbType.Int32, value, "=")
+                Me.SetFilter("Facility", "FacilityId", DbType.Int32, value, "=", String.Empty, "PackedAtFacilityId")
             End Set
         End Property
 

@@ -23,7 +23,7 @@ Partial Public Class ReportDataFactory
             Get
                 ' 0 is the fallback passed in for when no value is found, so an absent filter
                 ' reads the same as a filter on id 0.
-                Return GetFilterValue(Of Integer)("PackProductGroup", "PackProductGroupId", 0)
+                Return GetFilterValue(Of Integer)(ViewTableName, "PackProductGroupId", 0)
             End Get
             Set(value As Integer)
                 SetFilter(ViewTableName, "PackProductGroupId", DbType.Int32, value, arithOperator, "PackProductGroup " & arithOperator & " " & Convert.ToString(value), "PackProductGroupId")

@@ -447,7 +447,7 @@ Public Class ReworkPackrunTemplate
                     End If
                     'validation was ok so continue with saving the record to the database
                     Try
-                        Dim cmd As System.Data.Common.DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
+                        Using cmd As System.Data.Common.DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
                         Dim rowsAffected As Integer = ExecuteNonQuery(mSysArgs, Me.mDbTransaction, cmd)
                         ' A zero row count is treated as another user's change. ReOpenRequired
                         ' tells the caller to reload before retrying, and nothing after this point
@@ -471,6 +471,7 @@ Public Class ReworkPackrunTemplate
                         OldId = ID
                         mbIsNew = False
                         result.Result = IMethodResult.MethodResultStatus.Success
+                        End Using
                     Catch ex As Exception
                         result = New MethodResult("Error Saving Rework Packrun Template", ex)
                     End Try
@@ -1520,13 +1521,15 @@ Public Class ReworkPackrunTemplate
     ''' </summary>
     Public Function SaveNewProductDetails(ByVal reworkPackrunTemplateId As Integer, ByVal produceIds As List(Of KeyValuePair(Of Integer, Boolean)), ByVal varietyIds As List(Of KeyValuePair(Of Integer, Boolean)), ByVal gradeIds As List(Of KeyValuePair(Of Integer, Boolean)), ByVal handlingUnitIds As List(Of KeyValuePair(Of Integer, Boolean))) As IMethodResult
         Dim filterArgs As IFilterArguments
+        Dim result As IMethodResult
         ' The child objects are created without this object's transaction, so these deletes and
         ' inserts run outside mDbTransaction.
         With New ReworkPackrunTemplateProduce(mSysArgs)
             .EnforceDelete = True
             filterArgs = New ReworkPackrunTemplateProduce.FilterArguments
             CType(filterArgs, ReworkPackrunTemplateProduce.FilterArguments).ReworkPackrunTemplateId("=") = reworkPackrunTemplateId
-            .DeleteRecordsByFilterArguments(filterArgs, False, True)
+            result = .DeleteRecordsByFilterArguments(filterArgs, False, True)
+            If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
         End With
         For Each item In produceIds
             With New ReworkPackrunTemplateProduce(mSysArgs)
@@ -1534,7 +1537,8 @@ Public Class ReworkPackrunTemplate
                 .ReworkPackrunTemplateId = reworkPackrunTemplateId
                 .ProduceId = item.Key
                 .IsInwards = item.Value
-                .SaveRecord()
+                result = .SaveRecord()
+                If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
             End With
         Next
 
@@ -1543,7 +1547,8 @@ Public Class ReworkPackrunTemplate
             .EnforceDelete = True
             filterArgs = New ReworkPackrunTemplateVariety.FilterArguments
             CType(filterArgs, ReworkPackrunTemplateVariety.FilterArguments).ReworkPackrunTemplateId("=") = reworkPackrunTemplateId
-            .DeleteRecordsByFilterArguments(filterArgs, False, True)
+            result = .DeleteRecordsByFilterArguments(filterArgs, False, True)
+            If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
         End With
         For Each item In varietyIds
             With New ReworkPackrunTemplateVariety(mSysArgs)
@@ -1551,7 +1556,8 @@ Public Class ReworkPackrunTemplate
                 .ReworkPackrunTemplateId = reworkPackrunTemplateId
                 .VarietyId = item.Key
                 .IsInwards = item.Value
-                .SaveRecord()
+                result = .SaveRecord()
+                If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
             End With
         Next
 
@@ -1560,7 +1566,8 @@ Public Class ReworkPackrunTemplate
             .EnforceDelete = True
             filterArgs = New ReworkPackrunTemplateGrade.FilterArguments
             CType(filterArgs, ReworkPackrunTemplateGrade.FilterArguments).ReworkPackrunTemplateId("=") = reworkPackrunTemplateId
-            .DeleteRecordsByFilterArguments(filterArgs, False, True)
+            result = .DeleteRecordsByFilterArguments(filterArgs, False, True)
+            If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
         End With
         For Each item In gradeIds
             With New ReworkPackrunTemplateGrade(mSysArgs)
@@ -1568,7 +1575,8 @@ Public Class ReworkPackrunTemplate
                 .ReworkPackrunTemplateId = reworkPackrunTemplateId
                 .GradeId = item.Key
                 .IsInwards = item.Value
-                .SaveRecord()
+                result = .SaveRecord()
+                If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
             End With
         Next
 
@@ -1577,7 +1585,8 @@ Public Class ReworkPackrunTemplate
             .EnforceDelete = True
             filterArgs = New ReworkPackrunTemplateHandlingUnit.FilterArguments
             CType(filterArgs, ReworkPackrunTemplateHandlingUnit.FilterArguments).ReworkPackrunTemplateId("=") = reworkPackrunTemplateId
-            .DeleteRecordsByFilterArguments(filterArgs, False, True)
+            result = .DeleteRecordsByFilterArguments(filterArgs, False, True)
+            If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
         End With
         For Each item In handlingUnitIds
             With New ReworkPackrunTemplateHandlingUnit(mSysArgs)
@@ -1585,7 +1594,8 @@ Public Class ReworkPackrunTemplate
                 .ReworkPackrunTemplateId = reworkPackrunTemplateId
                 .HandlingUnitId = item.Key
                 .IsInwards = item.Value
-                .SaveRecord()
+                result = .SaveRecord()
+                If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
             End With
         Next
         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
@@ -1597,18 +1607,21 @@ Public Class ReworkPackrunTemplate
     Public Function SaveNewCostDetails(ByVal reworkPackrunTemplateId As Integer, ByVal operationalCostTemplateIds As List(Of Integer)) As IMethodResult
         'Save ReworkPackrunTemplateOperationalCostTemplate
         Dim filterArgs As IFilterArguments
+        Dim result As IMethodResult
         With New ReworkPackrunTemplateOperationalCostTemplate(mSysArgs)
             .EnforceDelete = True
             filterArgs = New ReworkPackrunTemplateOperationalCostTemplate.FilterArguments
             CType(filterArgs, ReworkPackrunTemplateOperationalCostTemplate.FilterArguments).ReworkPackrunTemplateId("=") = reworkPackrunTemplateId
-            .DeleteRecordsByFilterArguments(filterArgs, False, True)
+            result = .DeleteRecordsByFilterArguments(filterArgs, False, True)
+            If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
         End With
         For Each operationCostTemplateId In operationalCostTemplateIds
             With New ReworkPackrunTemplateOperationalCostTemplate(mSysArgs)
                 .AddNew()
                 .ReworkPackrunTemplateId = reworkPackrunTemplateId
                 .OperationalCostTemplateId = operationCostTemplateId
-                .SaveRecord()
+                result = .SaveRecord()
+                If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
             End With
         Next
 

@@ -58,8 +58,10 @@ Public Class SalesInvoiceBatchQuantitiesUpdater
                 InvoiceLineBatchQuantities = Nothing
                 prevsalesInvoiceLineId = invoiceLineId
             Next
+            dbTransaction.Commit()
+            dbConnection.Close()
         Catch ex As Exception
-            ' The connection is closed only on this error path.
+            ' On error the transaction is rolled back and the connection closed.
             dbTransaction.Rollback()
             dbConnection.Close()
             _sysargs.ShowErr(Me, ex.Message)

@@ -463,7 +463,7 @@ Imports Torvovia.Interfaces
 
   Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
     Dim myRtn As New List(Of IValidateRecordResult)
-    If ProductId = 0 Then
+    If ProductId = 0 OrElse ProductId = -1 Then
       myRtn.Add(New ValidateRecordResult(FieldNames.ProductId, "Product must be specified."))
     End If
     If String.IsNullOrEmpty(MappingCode) Then
@@ -1178,7 +1178,7 @@ Imports Torvovia.Interfaces
 
       column = New DataColumn(FieldNames.ProductId, GetType(System.Int32))
       ' ProductId defaults to -1, which the Product property treats as no product chosen.
-      ' ValidateRecord checks for 0.
+      ' ValidateRecord rejects both 0 and -1.
       column.DefaultValue = -1
       .Columns.Add(column)
 

@@ -99,9 +99,9 @@ Public Class SerialCommsHandler
         ConnectionState = Data.ConnectionState.Open
         Exit Sub
       End If
-      ConnectionState = Data.ConnectionState.Closed
-      Throw New ApplicationException("Unable to open COM Port: " & Config.ComPort)
     End If
+    ConnectionState = Data.ConnectionState.Closed
+    Throw New ApplicationException("Unable to open COM Port: " & Config.ComPort)
 
   End Sub
 

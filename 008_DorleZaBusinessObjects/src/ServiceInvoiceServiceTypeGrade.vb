@@ -820,11 +820,11 @@ Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
 
 Dim errors As List(Of IValidateRecordResult) = New List(Of IValidateRecordResult)
 
-If Me.ServiceInvoiceServiceTypeId = 0 Then
+If Me.ServiceInvoiceServiceTypeId <= 0 Then
 errors.Add(New ValidateRecordResult(ServiceInvoiceServiceTypeGrade.DISPLAY_FIELDNAME, "Service Invoice Service Type must be specified."))
 End If
 
-If Me.GradeId = 0 Then
+If Me.GradeId <= 0 Then
 errors.Add(New ValidateRecordResult(FieldNames.GradeId, "Grade must be specified."))
 End If
 

@@ -489,7 +489,7 @@ Public Class ShiftType
             ' gone. ReOpenRequired tells the caller to reload before trying again.
             If Data.ExecuteNonQuery(mSysArgs, mDbTransaction, myCommand) = 0 Then
                 ReOpenRequired = True
-                Return New MethodResult(IMethodResult.MethodResultStatus.RECORD_ALREADY_EXISTS)
+                Return New MethodResult(IMethodResult.MethodResultStatus.ReOpenRequired, ConcurrencyErrorMessage)
             End If
 
             If mbIsNew Then

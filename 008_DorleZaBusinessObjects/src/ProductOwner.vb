@@ -667,8 +667,10 @@ Public Class ProductOwner
                     For checkedValueIndex As Integer = 0 To checkedValues.Length - 1
                         Dim _productOwnerId As Integer = CInt(checkedValues(checkedValueIndex))
                         .ClearFilterParameters()
+                        .Id() = _productOwnerId
                         If Not RecordExists(filterArgs) Then
                             AddNew()
+                            EntityId = _enitityId
                             Dim resResult As IMethodResult = SaveRecord(False)
                             If resResult.Result <> IMethodResult.MethodResultStatus.Ok Then
                                 Return resResult
@@ -795,12 +797,12 @@ Public Class ProductOwner
 
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         Dim errors As New List(Of IValidateRecordResult)
-        ' Only 0 is rejected here; the column default for a missing entity is -1.
-        If EntityId = 0 Then errors.Add(New ValidateRecordResult(FieldNames.EntityId, "Entity must be specified."))
+        ' Both 0 and the column default of -1 mean no entity has been chosen.
+        If EntityId <= 0 Then errors.Add(New ValidateRecordResult(FieldNames.EntityId, "Entity must be specified."))
         ' Because the setter trims, this check also catches codes made only of spaces.
         If String.IsNullOrEmpty(ProductOwnerCode) Then errors.Add(New ValidateRecordResult(FieldNames.ProductOwnerCode, "Code must be specified."))
         If String.IsNullOrEmpty(ProductOwnerDescription) Then errors.Add(New ValidateRecordResult(FieldNames.ProductOwnerDescription, "Description must be specified."))
-        If PaymentMethodId = 0 Then errors.Add(New ValidateRecordResult(FieldNames.PaymentMethodId, "Payment Method must be specified."))
+        If PaymentMethodId <= 0 Then errors.Add(New ValidateRecordResult(FieldNames.PaymentMethodId, "Payment Method must be specified."))
         Return errors
     End Function
 

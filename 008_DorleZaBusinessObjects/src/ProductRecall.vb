@@ -763,16 +763,16 @@ Public Class ProductRecall
 
         Dim errors As New List(Of IValidateRecordResult)
 
-        If Me.ProductIssueLineId = 0 Then
+        If Me.ProductIssueLineId <= 0 Then
             errors.Add(New ValidateRecordResult(ProductRecall.DISPLAY_FIELDNAME, "Product Issue Line must be specified."))
         End If
-        If Me.InwardsReceiptId = 0 Then
+        If Me.InwardsReceiptId <= 0 Then
             errors.Add(New ValidateRecordResult("InwardsReceiptId", "Inwards Receipt must be specified."))
         End If
-        If Me.ProductId = 0 Then
+        If Me.ProductId <= 0 Then
             errors.Add(New ValidateRecordResult("ProductId", "Product must be specified."))
         End If
-        If Me.PalletTypeId = 0 Then
+        If Me.PalletTypeId <= 0 Then
             errors.Add(New ValidateRecordResult("PalletTypeId", "Pallet Type must be specified."))
         End If
 

@@ -1247,7 +1247,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
 
         'Check Mandatory fields
 
-        If ProduceId = 0 Then
+        If ProduceId = 0 OrElse ProduceId = -1 Then
             errors.Add(New ValidateRecordResult("ProduceId", "Produce must be specified."))
         End If
 

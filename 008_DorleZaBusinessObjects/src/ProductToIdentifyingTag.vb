@@ -593,7 +593,7 @@ Public Class ProductToIdentifyingTag
 
     Dim errors As New List(Of IValidateRecordResult)
 
-    If ProductId = 0 Then errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Product must be specified."))
+    If ProductId = 0 OrElse ProductId = -1 Then errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Product must be specified."))
     If IdentifyingTagId = 0 Then errors.Add(New ValidateRecordResult("IdentifyingTagId", "Identifying Tag must be specified."))
 
     Return errors
@@ -1325,17 +1325,19 @@ Public Class ProductToIdentifyingTag
     Dim result As IMethodResult = New MethodResult(IMethodResult.MethodResultStatus.Successful)
     Dim tagLink As New ProductToIdentifyingTag(mSysArgs, MyBase.DbTransaction)
     Dim tagLinkFilter As New ProductToIdentifyingTag.FilterArguments
+    ' Cache start so SQLite doesn't crash wth PK or Unique index violations. Started once, as
+    ' CacheStart discards what is queued, so every product's events reach the CacheCommit.
+    mSysArgs.ObjectEvents.CacheStart()
     For Each prodId As Integer In productIds
       tagLinkFilter.ProductId() = prodId
       ' EnforceDelete makes DeleteRecord remove rows even when their DeletedDate is already
       ' before the server date.
       tagLink.EnforceDelete = True
-      ' Cache start so SQLite doesn't crash wth PK or Unique index violations
-      mSysArgs.ObjectEvents.CacheStart()
       ' Existing links for this product are removed before the new set is inserted. Events are
       ' queued by the CacheStart above until CacheCommit.
       result = tagLink.DeleteRecordsByFilterArguments(tagLinkFilter, True, False)
       If Not result.IsSuccessful Then
+        mSysArgs.ObjectEvents.CacheCommit()
         Return result
       End If
       For Each tagId As Integer In tagIds
@@ -1347,6 +1349,7 @@ Public Class ProductToIdentifyingTag
           .IdentifyingTagId = tagId
           result = .SaveRecord()
           If Not result.IsSuccessful Then
+            mSysArgs.ObjectEvents.CacheCommit()
             Return result
           End If
         End With

@@ -772,14 +772,14 @@ Public Class ProductToOrderProduct
 		' Check the field to see if it is valid
 
 		Select Case fieldName
-			' Only 0 is rejected. Any field name not listed returns an empty, successful
+			' Unset ids (0 or less) are rejected. Any field name not listed returns an empty, successful
 			' result.
 			Case DISPLAY_FIELDNAME
-         If ProductId = 0 Then
+         If ProductId <= 0 Then
            Return New ValidateRecordResult(fieldName, DISPLAY_FIELDNAME & " must be specified.")
          End If
        Case "OrderProductId"
-         If OrderProductId = 0 Then
+         If OrderProductId <= 0 Then
            Return New ValidateRecordResult(fieldName, "OrderProductId" & " must be specified.")
          End If
      End Select
@@ -800,10 +800,10 @@ Public Class ProductToOrderProduct
      Dim errors As New List(Of IValidateRecordResult)
 
      ' Process each field that has subsequently caused a validation error condition
-     If ProductId = 0 Then
+     If ProductId <= 0 Then
        errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Product must be specified."))
      End If
-     If OrderProductId = 0 Then
+     If OrderProductId <= 0 Then
        errors.Add(New ValidateRecordResult("OrderProductId", "Order Product must be specified."))
      End If
      Return errors

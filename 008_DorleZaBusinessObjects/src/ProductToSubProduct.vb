@@ -675,10 +675,10 @@ Public Class ProductToSubProduct
 
     Overloads Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         Dim aList As New List(Of IValidateRecordResult)
-        If ProductId = 0 Then
+        If ProductId <= 0 Then
             aList.Add(New ValidateRecordResult(FieldNames.ProductId, "Product must be specified."))
         End If
-        If SubProductId = 0 Then
+        If SubProductId <= 0 Then
             aList.Add(New ValidateRecordResult(FieldNames.SubProductId, "Sub Product must be specified."))
         End If
 

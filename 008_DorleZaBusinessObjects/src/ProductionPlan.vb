@@ -58,6 +58,7 @@ Public Class ProductionPlan
     ''' starts it as an empty list.
     ''' </summary>
     Private Property GraderIdsNew As IEnumerable(Of Integer)
+    Private graderIdsAssigned As Boolean
 
     ''' <summary>
     ''' The getter reads the grader links stored in the database, not the pending set.
@@ -77,6 +78,7 @@ Public Class ProductionPlan
             ' each id missing from it but linked in the database is deleted, and each id in it
             ' but not linked is added.
             GraderIdsNew = value
+            graderIdsAssigned = True
         End Set
     End Property
 
@@ -673,6 +675,8 @@ Public Class ProductionPlan
                 SaveRecordAudit(action)
 
                 mDataRow.AcceptChanges()
+                OldId = Me.ID
+                mbIsNew = False
 
                 If broadCastEvents Then
                     Broadcast(action, Me.ID)
@@ -689,9 +693,9 @@ Public Class ProductionPlan
                 ' {2} and removed {7}.
                 Dim added = selectedGraders.Except(existingGraders)
                 Dim removed = existingGraders.Except(selectedGraders)
-                If added.Count + removed.Count > 0 Then
+                If graderIdsAssigned AndAlso added.Count + removed.Count > 0 Then
                     For Each graderId As Integer In added
-                        Dim ppg As ProductionPlanToGrader = New ProductionPlanToGrader(mSysArgs)
+                        Dim ppg As ProductionPlanToGrader = New ProductionPlanToGrader(mSysArgs, mDbTransaction)
                         ppg.AddNew()
                         ppg.GraderId = graderId
                         ppg.ProductionPlanId = Me.ID
@@ -704,7 +708,7 @@ Public Class ProductionPlan
                     Next graderId
 
                     For Each graderId As Integer In removed
-                        Dim ppg As ProductionPlanToGrader = New ProductionPlanToGrader(mSysArgs)
+                        Dim ppg As ProductionPlanToGrader = New ProductionPlanToGrader(mSysArgs, mDbTransaction)
                         ' EnforceDelete makes the removal of a grader link permanent rather
                         ' than a soft delete, so unticking a grader leaves no deleted link row
                         ' behind.
@@ -720,9 +724,6 @@ Public Class ProductionPlan
                     Next graderId
 
                 End If
-
-                OldId = Me.ID
-                mbIsNew = False
 
                 oMethRes.Result = IMethodResult.MethodResultStatus.Succeeded
 
@@ -800,7 +801,7 @@ Public Class ProductionPlan
 
             Dim added = selectedGraders.Except(existingGraders)
             Dim removed = existingGraders.Except(selectedGraders)
-            If added.Count + removed.Count > 0 Then
+            If graderIdsAssigned AndAlso added.Count + removed.Count > 0 Then
                 Return True
             End If
             Return MyBase.HasChanges
@@ -1437,7 +1438,9 @@ Public Class ProductionPlan
                                " INNER JOIN dbo.[PackrunType] ON [dbo].[ProductionPlan].[PackrunTypeId] = dbo.[PackrunType].[PackrunTypeID]"
 
                 defaultSql = ""
-                orderBySql = " ORDER BY PackingDate DESC"
+                If String.IsNullOrEmpty(orderBySql) Then
+                    orderBySql = " ORDER BY PackingDate DESC"
+                End If
 
             Case Else
                 Throw New SystemException("filterArgs.OptionalStringArgument not supported.")
@@ -2421,7 +2424,7 @@ Public Class ProductionPlan
     ''' <summary>
     ''' Rewrites ScheduleSortOrder and PackingDate for every plan in the dictionary in one
     ''' batch. The batch runs on a new connection and a new transaction, and that transaction is
-    ''' assigned to mDbTransaction. The numbering follows the enumeration order of the
+    ''' assigned to mDbTransaction while the batch runs. The numbering follows the enumeration order of the
     ''' dictionary keys and of each date's sequence.
     ''' </summary>
     Public Function UpdateProductionPlansForSchedule(dateGroupedPlanData As IDictionary(Of Date, IEnumerable(Of PlanRecord))) As IMethodResult
@@ -2447,10 +2450,14 @@ Public Class ProductionPlan
             orderIndex = 1
         Next updateWeek
 
+        Dim previousTransaction As DbTransaction = Me.mDbTransaction
+        Dim connection As DbConnection = Nothing
+        Dim transaction As DbTransaction = Nothing
         Try
-            Dim connection As DbConnection = Me.mSysArgs.Db.CreateConnection()
+            connection = Me.mSysArgs.Db.CreateConnection()
             connection.Open()
-            Me.mDbTransaction = connection.BeginTransaction()
+            transaction = connection.BeginTransaction()
+            Me.mDbTransaction = transaction
 
             Using dbCommand As DbCommand = Me.mDb.GetSqlStringCommand(sqlstmt)
                 ' Parameters are added in the same order and with the same index as the
@@ -2476,8 +2483,13 @@ Public Class ProductionPlan
             Me.mDbTransaction.Commit()
             Return result
         Catch ex As Exception
-            Me.mDbTransaction.Rollback()
+            ' Only the batch's own transaction is rolled back; when Open or BeginTransaction
+            ' failed there is none, and the caller's transaction is left alone.
+            If transaction IsNot Nothing Then transaction.Rollback()
             Return New MethodResult(IMethodResult.MethodResultStatus.SqlError, ex.Message)
+        Finally
+            Me.mDbTransaction = previousTransaction
+            If connection IsNot Nothing Then connection.Dispose()
         End Try
     End Function
     ''' <summary>
@@ -2485,7 +2497,10 @@ Public Class ProductionPlan
     ''' are compared by day only, so a different time on the same day counts as no change.
     ''' </summary>
     Public Function UpdateScheduleSortOrder(productionPlanId As Integer, sortOrder As Integer, currentPackingDate As Date) As IMethodResult
-        Me.OpenRecord(productionPlanId)
+        Dim openResult As IMethodResult = Me.OpenRecord(productionPlanId)
+        If openResult.Result <> IMethodResult.MethodResultStatus.Succeeded Then
+            Return openResult
+        End If
         If Me.ScheduleSortOrder = sortOrder Then
             If Me.PackingDate.Date = currentPackingDate.Date Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.InvalidData)

@@ -1138,16 +1138,18 @@ Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
 
   ' Document any inputs that do not meet basic field rules - data type, nullable constraints
   If ProductionPlanId = 0 Then errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Production Plan must be specified."))
-  If SupplierId = 0 Then errors.Add(New ValidateRecordResult(FieldNames.SupplierId, "Supplier must be specified."))
-  If SupplierModuleId = 0 Then errors.Add(New ValidateRecordResult(FieldNames.SupplierModuleId, "Supplier Module must be specified."))
-  If PlantingId = 0 Then errors.Add(New ValidateRecordResult(FieldNames.PlantingId, "Planting must be specified."))
-  If BatchId = 0 Then errors.Add(New ValidateRecordResult(FieldNames.BatchId, "Batch must be specified."))
-  If ProductId = 0 Then errors.Add(New ValidateRecordResult(FieldNames.ProductId, "Product must be specified."))
-  If ProduceId = 0 Then errors.Add(New ValidateRecordResult(FieldNames.ProduceId, "Produce must be specified."))
-  If VarietyId = 0 Then errors.Add(New ValidateRecordResult(FieldNames.VarietyId, "Variety must be specified."))
+  If SupplierId <= 0 Then errors.Add(New ValidateRecordResult(FieldNames.SupplierId, "Supplier must be specified."))
+  If SupplierModuleId <= 0 Then errors.Add(New ValidateRecordResult(FieldNames.SupplierModuleId, "Supplier Module must be specified."))
+  If PlantingId <= 0 Then errors.Add(New ValidateRecordResult(FieldNames.PlantingId, "Planting must be specified."))
+  If BatchId <= 0 Then errors.Add(New ValidateRecordResult(FieldNames.BatchId, "Batch must be specified."))
+  If ProductId <= 0 Then errors.Add(New ValidateRecordResult(FieldNames.ProductId, "Product must be specified."))
+  If ProduceId <= 0 Then errors.Add(New ValidateRecordResult(FieldNames.ProduceId, "Produce must be specified."))
+  If VarietyId <= 0 Then errors.Add(New ValidateRecordResult(FieldNames.VarietyId, "Variety must be specified."))
+  ' Grade, size and brand have a seeded -1 'N/A' row that products default to, so -1 is a
+  ' stored choice here and only 0 is rejected.
   If GradeId = 0 Then errors.Add(New ValidateRecordResult(FieldNames.GradeId, "Grade must be specified."))
   If ProductSizeId = 0 Then errors.Add(New ValidateRecordResult(FieldNames.ProductSizeId, "Product Size must be specified."))
-  If HandlingUnitId = 0 Then errors.Add(New ValidateRecordResult(FieldNames.HandlingUnitId, "Handling Unit must be specified."))
+  If HandlingUnitId <= 0 Then errors.Add(New ValidateRecordResult(FieldNames.HandlingUnitId, "Handling Unit must be specified."))
   If BrandId = 0 Then errors.Add(New ValidateRecordResult(FieldNames.BrandId, "Brand must be specified."))
   ' Only zero is rejected. The column default is 0, so a quantity that was never set fails here.
   If RequestedQuantity = 0 Then errors.Add(New ValidateRecordResult(FieldNames.RequestedQuantity, "Requested Quantity must be specified."))
@@ -2541,8 +2543,8 @@ Public Function CreateNewLine(ByVal productionPlanId As Int32, ByVal supplierId 
 End Function
 
 ''' <summary>
-''' Total RequestedQuantity over the lines matched by filterArgs. Returns 0 on any failure, so an
-''' error reads the same as nothing allocated.
+''' Total RequestedQuantity over the lines matched by filterArgs. A failed query passes its
+''' exception on to the caller.
 ''' </summary>
 Public Function GetQuantityAllocated(ByVal filterArgs As FilterArguments) As Integer
   Try
@@ -2555,7 +2557,7 @@ Public Function GetQuantityAllocated(ByVal filterArgs As FilterArguments) As Int
       Return Torvovia.Core.Data.ExecuteScalar(Of Integer)(mSysArgs, mDbTransaction, dbcommand, 0)
     End Using
   Catch ex As Exception
-    Return 0
+    Throw
   End Try
 End Function
 

@@ -117,7 +117,7 @@ Partial Public Class ProductionPlanTemplate
 #End Region
 
 #Region " Properties and methods added to Class "
-    Private Property GraderIdsNew As IEnumerable(Of Integer) = New List(Of Integer)()
+    Private Property GraderIdsNew As IEnumerable(Of Integer)
 
     Public Property GraderIds As IEnumerable(Of Integer)
         Get
@@ -668,6 +668,9 @@ Partial Public Class ProductionPlanTemplate
 
                         ' ### PERFORM applicaton specific 'AcceptChanges' related tasks BEFORE 'AcceptChanges' is called ###
                         mDataRow.AcceptChanges() 'Resets the RowState, so HasChanged property will return False even though there may be more than one entity to save changes to
+                        OldId = ID
+                        'Record is now saved so turn IsNew off
+                        mbIsNew = False
 
                         If broadCastEvents Then Broadcast(zalbeRexAction, Me.ID)
 
@@ -676,7 +679,7 @@ Partial Public Class ProductionPlanTemplate
                         ' from. Both Except results are lazy and are enumerated again by the
                         ' loops.
                         Dim prodPlanTemplateLineId = Me.GraderIds
-                        Dim prodPlanTemplateLineIdNew = Me.GraderIdsNew
+                        Dim prodPlanTemplateLineIdNew = If(Me.GraderIdsNew, prodPlanTemplateLineId)
 
                         ' Except returns distinct values, so duplicate ids in GraderIdsNew
                         ' produce one link each.
@@ -689,7 +692,7 @@ Partial Public Class ProductionPlanTemplate
                         If insertedIds.Count + deletedIds.Count > 0 Then
 
                             For Each i As Integer In insertedIds
-                                Dim item = New ProductionPlanTemplateToGrader(mSysArgs)
+                                Dim item = New ProductionPlanTemplateToGrader(mSysArgs, mDbTransaction)
                                 item.AddNew()
 
                                 item.GraderId = i
@@ -701,7 +704,7 @@ Partial Public Class ProductionPlanTemplate
                             Next
 
                             For Each i As Integer In deletedIds
-                                Dim relatedItem As New ProductionPlanTemplateToGrader(mSysArgs)
+                                Dim relatedItem As New ProductionPlanTemplateToGrader(mSysArgs, mDbTransaction)
                                 relatedItem.EnforceDelete = True
                                 Dim relatedFilterArgs As New ProductionPlanTemplateToGrader.FilterArguments
                                 relatedFilterArgs.GraderId("=") = i
@@ -712,9 +715,6 @@ Partial Public Class ProductionPlanTemplate
 
                         End If
 
-                        OldId = ID
-                        'Record is now saved so turn IsNew off
-                        mbIsNew = False
                         myResult.Result = IMethodResult.MethodResultStatus.Success
 
                     Catch ex As Exception
@@ -792,7 +792,7 @@ Partial Public Class ProductionPlanTemplate
         Get
 
             Dim prodPlanTemplateLineId = Me.GraderIds
-            Dim prodPlanTemplateLineIdNew = Me.GraderIdsNew
+            Dim prodPlanTemplateLineIdNew = If(Me.GraderIdsNew, prodPlanTemplateLineId)
 
             Dim insertedIds As IEnumerable(Of Integer) = prodPlanTemplateLineIdNew.Except(prodPlanTemplateLineId)
             Dim deletedIds As IEnumerable(Of Integer) = prodPlanTemplateLineId.Except(prodPlanTemplateLineIdNew)

@@ -505,8 +505,12 @@ Public Class ProductionPlanTemplateLine : Inherits BaseBusinessClass
                     For idx As Integer = 0 To checkedValues.Length - 1
                         Dim intChildId As Integer = checkedValues(idx)
                         .ClearFilterParameters()
+                        .ProductionPlanTemplateId("=") = intParentId
+                        .ProductId("=") = intChildId
                         If Not RecordExists(filterArgs) Then
                             Me.AddNew()
+                            Me.ProductionPlanTemplateId = intParentId
+                            Me.ProductId = intChildId
 
                             Dim methodResult = Me.SaveRecord(False)
                             If methodResult.Result <> IMethodResult.MethodResultStatus.Success Then
@@ -517,7 +521,8 @@ Public Class ProductionPlanTemplateLine : Inherits BaseBusinessClass
                     For idx As Integer = 0 To unCheckedValues.Length - 1
                         Dim intChildId As Integer = unCheckedValues(idx)
                         .ClearFilterParameters()
-                        .Id("=") = intChildId
+                        .ProductionPlanTemplateId("=") = intParentId
+                        .ProductId("=") = intChildId
                         If RecordExists(filterArgs) Then
                             Me.EnforceDelete = True
                             Dim methodResult = Me.DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -630,12 +635,12 @@ Public Class ProductionPlanTemplateLine : Inherits BaseBusinessClass
 
     Public Overrides Function ValidateRecord() As System.Collections.Generic.List(Of IValidateRecordResult)
         Dim errors As New System.Collections.Generic.List(Of IValidateRecordResult)
-        ' A value of 0 counts as unset. The ProductId column defaults to -1, so only an
-        ' explicit 0 fails the product test.
+        ' A value of 0 counts as unset. The ProductId column defaults to -1, so both 0 and
+        ' -1 fail the product test.
         If ProductionPlanTemplateId = 0 Then
             errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Production Plan Template must be specified."))
         End If
-        If ProductId = 0 Then
+        If ProductId = 0 OrElse ProductId = -1 Then
             errors.Add(New ValidateRecordResult("ProductId", "Product must be specified."))
         End If
         ' Only zero is rejected; negative quantities pass this check.

@@ -1419,9 +1419,9 @@ Public Class ProductionPlanToOrderLine
 ''' <returns>returns the requested quantity total</returns>
     Function GetRequestedQuantity(filterArgs As ProductionPlanToOrderLine.FilterArguments) As Integer
         ' SUM gives NULL when no row matches, and the default of 0 covers that. For example, rows
-        ' of 5 and 7 give 12. Any exception also returns 0, so callers cannot tell a failure from
-        ' an empty match. SQL Server raises an overflow when an int SUM exceeds the int range, and
-        ' that too ends as 0.
+        ' of 5 and 7 give 12. Any exception is passed on to the caller, so a failure is not
+        ' mistaken for an empty match. SQL Server raises an overflow when an int SUM exceeds the
+        ' int range, and that too is passed on.
         Try
             ' builds the sql command to get the sum of requested quantity for each product
             Dim selectSql As String = "SELECT SUM(ProductionPlanToOrderLine.RequestedQuantity) AS RequestedQuantity FROM ProductionPlanToOrderLine"
@@ -1429,7 +1429,7 @@ Public Class ProductionPlanToOrderLine
                 Return Torvovia.Core.Data.ExecuteScalar(Of Integer)(mSysArgs, mDbTransaction, cm, 0)
             End Using
         Catch ex As Exception
-            Return 0
+            Throw
         End Try
     End Function
 

@@ -464,6 +464,7 @@ Partial	 Public Class Promotion
                     For intIdx = 0 To CInt(checkedValues.Length - 1)
                         Dim iId As Integer = checkedValues(intIdx)
                         .ClearFilterParameters()
+                        .Id("=") = iId
                         If RecordExists(args) = False Then
                             AddNew()
                             Dim oResult As Torvovia.Interfaces.IMethodResult = SaveRecord(False)

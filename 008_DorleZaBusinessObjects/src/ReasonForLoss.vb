@@ -721,8 +721,8 @@ Public Class ReasonForLoss
 
         If String.IsNullOrEmpty(Me.ReasonForLossCode) Then errors.Add(New ValidateRecordResult(FieldNames.ReasonForLossCode, "Code must be specified."))
         If String.IsNullOrEmpty(Me.ReasonForLossDescription) Then errors.Add(New ValidateRecordResult(ReasonForLoss.DISPLAY_FIELDNAME, "Description must be specified."))
-        ' Only 0 is rejected here.
-        If Me.LossTypeId = 0 Then errors.Add(New ValidateRecordResult(FieldNames.LossTypeId, "Loss Type must be specified."))
+        ' 0 and the column default -1 are rejected here.
+        If Me.LossTypeId = 0 OrElse Me.LossTypeId = -1 Then errors.Add(New ValidateRecordResult(FieldNames.LossTypeId, "Loss Type must be specified."))
 
         Return errors
 

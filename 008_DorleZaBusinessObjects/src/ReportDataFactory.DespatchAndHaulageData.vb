@@ -467,7 +467,7 @@ Partial Public Class ReportDataFactory
         Dim supplierSubString As String = ", (SELECT  SUBSTRING((SELECT ', ' + PMS.PackagingMaterialSupplierDescription " &
                                                     "FROM dbo.PackagingMaterialSupplier AS PMS " &
                                                     "INNER JOIN dbo.PackagingMaterialToPackagingMaterialSupplier ON PMS.PackagingMaterialSupplierId = dbo.PackagingMaterialToPackagingMaterialSupplier.PackagingMaterialSupplierId  " &
-                                                    "WHERE dbo.PackagingMaterialToPackagingMaterialSupplier.PackagingMaterialId = dbo.vw_PackagingTransactionReport.PackagingMaterialId FOR XML PATH('')), 2, 200000)) AS [Supplier Description]"
+                                                    "WHERE dbo.PackagingMaterialToPackagingMaterialSupplier.PackagingMaterialId = dbo.vw_PackagingTransactionReport.PackagingMaterialId FOR XML PATH(''), TYPE).value('.', 'NVARCHAR(MAX)'), 2, 200000)) AS [Supplier Description]"
 
 
         Dim sql As String = "SELECT [Transaction Date], [Adjusted Available Stock], [Adjusted In Use], Reference, [Cost Price], [Order Type Code], [Order Type Description], " &

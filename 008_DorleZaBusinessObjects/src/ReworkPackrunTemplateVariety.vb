@@ -796,6 +796,7 @@ Public Class ReworkPackrunTemplateVariety
 
                 'add checked values
                 With mFilterArgs
+                    If checkedValues IsNot Nothing Then
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim lngListId As Integer = checkedValues(i)
                         .ClearFilterParameters()
@@ -811,7 +812,9 @@ Public Class ReworkPackrunTemplateVariety
                             End If
                         End If
                     Next
+                    End If
                     'delete unchecked values
+                    If unCheckedValues IsNot Nothing Then
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim lngListId As Integer = unCheckedValues(i)
                         .ClearFilterParameters()
@@ -825,6 +828,7 @@ Public Class ReworkPackrunTemplateVariety
                             End If
                         End If
                     Next
+                    End If
                 End With
 
                 Return New MethodResult(IMethodResult.MethodResultStatus.Ok)
@@ -934,7 +938,7 @@ Public Class ReworkPackrunTemplateVariety
         If Me.ReworkPackrunTemplateId = 0 Then
             errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Rework Packrun Template must be specified."))
         End If
-        If Me.VarietyId = 0 Then
+        If Me.VarietyId <= 0 Then
             errors.Add(New ValidateRecordResult("VarietyId", "Variety must be specified."))
         End If
         Return errors

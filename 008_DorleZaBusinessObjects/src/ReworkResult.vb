@@ -510,6 +510,7 @@ Public Class ReworkResult : Inherits BaseBusinessClass
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim idToCheck As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .Id = idToCheck
                         If Not RecordExists(filterArgs) Then
                             AddNew()
                             Dim saveResult As IMethodResult = SaveRecord(False)
@@ -715,7 +716,7 @@ Public Class ReworkResult : Inherits BaseBusinessClass
                         Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     End With 'Filter Args
                 Catch Ex As Exception
-                    ' SqlExceptions with this error code go through the foreign-key message
+                    ' SqlExceptions with this error number go through the foreign-key message
                     ' helper; every other failure gets the generic text with the exception
                     ' message.
                     If TypeOf Ex Is System.Data.SqlClient.SqlException AndAlso CType(Ex, System.Data.SqlClient.SqlException).Number = 547 Then

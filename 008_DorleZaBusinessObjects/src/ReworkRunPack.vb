@@ -686,11 +686,15 @@ Public Class ReworkRunPack
 					For Each childId In checkedValues
 						Dim intChildId As Integer = CInt(childId)
 						.ClearFilterParameters()
+						.ReworkRunId = intparentId
+						.PackId = intChildId
 						
 		                If Not RecordExists(filterArgs) Then
 			                ' AddNew reuses this instance, so the record previously loaded
 			                ' into Me is discarded.
 			                Me.AddNew()
+			                Me.ReworkRunId = intparentId
+			                Me.PackId = intChildId
 		                	Dim objUpdateResult As IMethodResult = Me.SaveRecord(False)
 		                	If objUpdateResult.Result <> IMethodResult.MethodResultStatus.Success Then
 								Return objUpdateResult
@@ -700,7 +704,8 @@ Public Class ReworkRunPack
 					For Each childId In unCheckedValues
 						Dim intChildId As Integer = CInt(childId)
 						.ClearFilterParameters()
-						.Id("=") = intChildId
+						.ReworkRunId = intparentId
+						.PackId = intChildId
 						
 			            If RecordExists(filterArgs) Then
 			            	' EnforceDelete stays True on this instance after the loop ends,
@@ -1935,7 +1940,10 @@ Public Class ReworkRunPack
                    ' -1 is the same value the pallet columns of this class use for an unset
                    ' reference.
                    refPack.PalletId = -1
-                   refPack.SaveRecord()
+                   Dim objPackResult As IMethodResult = refPack.SaveRecord()
+                   If objPackResult.Result <> IMethodResult.MethodResultStatus.Success Then
+                       Throw New ApplicationException("Unable to reset pack pallet. " & objPackResult.ErrorMessage)
+                   End If
 
                End If
 

@@ -614,6 +614,7 @@ Public Class ReworkRunReportFormat : Inherits BaseBusinessClass
             For i As Integer = 0 To checkedValues.Length - 1 Step 1
                 Dim detailVariantId As Integer = CType(checkedValues(i), Integer)
                 .ClearFilterParameters()
+                .Id("=") = detailVariantId
 
                 If Not RecordExists(filterArgs) Then
                     AddNew()

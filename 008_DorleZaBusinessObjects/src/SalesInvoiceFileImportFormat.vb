@@ -582,7 +582,7 @@ Public Class SalesInvoiceFileImportFormat
             If broadCastEvents Then Broadcast(Torvovia.Interfaces.IObjectEvents.zalbeRexAction.DeleteRecord, value)
             Return New MethodResult(MethodResultStatus.Success)
         Catch ex As Exception
-            ' Only SQL errors with this error code get the foreign-key wording from
+            ' Only SQL errors with this error number get the foreign-key wording from
             ' CoreApplication; everything else gets the generic delete message.
             If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)

@@ -622,10 +622,14 @@ Imports Torvovia.Interfaces
                     For i = 0 To checkedValues.Length - 1
                         myId = CType(checkedValues(i), Integer)
                         .ClearFilterParameters()
+                        .SalesInvoiceId = CInt(parentId)
+                        .HandlingUnitId = myId
                         If Not RecordExists(filterArgs) Then
                             ' AddNew replaces the data row, so whatever record this object held
                             ' before is discarded.
                             AddNew()
+                            SalesInvoiceId = CInt(parentId)
+                            HandlingUnitId = myId
                             '** Save initial values
                             oResult = SaveRecord(False)
                             If oResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK Then
@@ -638,7 +642,8 @@ Imports Torvovia.Interfaces
                     For i = 0 To unCheckedValues.Length - 1
                         myId = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
-                        .Id = myId
+                        .SalesInvoiceId = CInt(parentId)
+                        .HandlingUnitId = myId
                         If RecordExists(filterArgs) = True Then
                             ' EnforceDelete stays set on this object after the method returns, so
                             ' later DeleteRecord calls on the same instance also skip the
@@ -1280,7 +1285,7 @@ Imports Torvovia.Interfaces
                 sOrderBy = ""
                 ' The LEFT OUTER JOIN keeps rows with no matching invoice; their [Sales Invoice]
                 ' text is then null. The ORDER BY below replaces the empty value set just above.
-                sSQL = "SELECT  [dbo].[SalesInvoiceHandlingUnitSummary].SalesInvoiceHandlingUnitSummaryID As [ID], [dbo].[SalesInvoice].SalesInvoiceDate AS [Sales Invoice] FROM [dbo].[SalesInvoiceHandlingUnitSummary]  LEFT OUTER JOIN [dbo].[SalesInvoice] ON [dbo].[SalesInvoiceHandlingUnitSummary].SalesInvoiceID = [dbo].[SalesInvoice].SalesInvoiceID"
+                sSQL = "SELECT  [dbo].[SalesInvoiceHandlingUnitSummary].SalesInvoiceHandlingUnitSummaryID As [ID], [dbo].[SalesInvoice].SalesInvoiceDate AS [Sales Invoice] FROM [dbo].[SalesInvoiceHandlingUnitSummary]  LEFT OUTER JOIN [dbo].[SalesInvoice] ON [dbo].[SalesInvoiceHandlingUnitSummary].SalesInvoiceID = [dbo].[SalesInvoice].SalesInvioceID"
                 sOrderBy = " ORDER BY dbo.SalesInvoice.SalesInvoiceDate ASC"
 
             Case Else
@@ -1347,7 +1352,7 @@ Imports Torvovia.Interfaces
                 ' The INNER JOINs leave out any row whose invoice or handling unit has no match.
                 ' SalesInvoiceDate is selected twice, once under its own name and once as [Sales
                 ' Invoice].
-                sSQL = "SELECT [dbo].[SalesInvoiceHandlingUnitSummary].SalesInvoiceHandlingUnitSummaryID AS [ID], [dbo].[SalesInvoice].SalesInvoiceDate, [dbo].[SalesInvoice].SalesInvoiceDate AS [Sales Invoice], [dbo].[HandlingUnit].HandlingUnitId, [dbo].[HandlingUnit].HandlingUnitDescription AS [Handling Unit], [dbo].[SalesInvoiceHandlingUnitSummary].Quantity AS [Quantity], [dbo].[SalesInvoiceHandlingUnitSummary].ChargeRate AS [Charge Rate], [dbo].[SalesInvoiceHandlingUnitSummary].DeletedDate AS [Deleted Date], [dbo].[SalesInvoiceHandlingUnitSummary].ConcurTimeStamp AS [Concur Time Stamp] FROM [dbo].[SalesInvoiceHandlingUnitSummary]  INNER JOIN dbo.[SalesInvoice] ON [dbo].[SalesInvoiceHandlingUnitSummary].[SalesInvoiceID] = dbo.[SalesInvoice].[SalesInvoiceID] INNER JOIN dbo.[HandlingUnit] ON [dbo].[SalesInvoiceHandlingUnitSummary].[HandlingUnitID] = dbo.[HandlingUnit].[HandlingUnitId]"
+                sSQL = "SELECT [dbo].[SalesInvoiceHandlingUnitSummary].SalesInvoiceHandlingUnitSummaryID AS [ID], [dbo].[SalesInvoice].SalesInvoiceDate, [dbo].[SalesInvoice].SalesInvoiceDate AS [Sales Invoice], [dbo].[HandlingUnit].HandlingUnitId, [dbo].[HandlingUnit].HandlingUnitDescription AS [Handling Unit], [dbo].[SalesInvoiceHandlingUnitSummary].Quantity AS [Quantity], [dbo].[SalesInvoiceHandlingUnitSummary].ChargeRate AS [Charge Rate], [dbo].[SalesInvoiceHandlingUnitSummary].DeletedDate AS [Deleted Date], [dbo].[SalesInvoiceHandlingUnitSummary].ConcurTimeStamp AS [Concur Time Stamp] FROM [dbo].[SalesInvoiceHandlingUnitSummary]  INNER JOIN dbo.[SalesInvoice] ON [dbo].[SalesInvoiceHandlingUnitSummary].[SalesInvoiceID] = dbo.[SalesInvoice].[SalesInvioceID] INNER JOIN dbo.[HandlingUnit] ON [dbo].[SalesInvoiceHandlingUnitSummary].[HandlingUnitID] = dbo.[HandlingUnit].[HandlingUnitId]"
                 Dim sSubSelect As String = ""
 
                 '** Create the whereconditions portion of sql that will go into sSubSelect 

@@ -1130,7 +1130,7 @@ Public Overrides Function FetchListForComboControl(ByVal filterArgs As Torvovia.
 			sqlOrderBy = ""
 
 			sql = "SELECT " & " [dbo].[SalesInvoiceLine].SalesInvoiceLineID As [ID], [dbo].[SalesInvoice].SalesInvoiceDate AS [Sales Invoice] FROM [dbo].[SalesInvoiceLine]" &
-				"  LEFT OUTER JOIN [dbo].[SalesInvoice] ON [dbo].[SalesInvoiceLine].SalesInvoiceID = [dbo].[SalesInvoice].SalesInvoiceDate"
+				"  LEFT OUTER JOIN [dbo].[SalesInvoice] ON [dbo].[SalesInvoiceLine].SalesInvoiceID = [dbo].[SalesInvoice].SalesInvioceID"
 			sqlOrderBy = " ORDER BY dbo.SalesInvoice.SalesInvoiceDate ASC"
 
 		Case Else
@@ -1199,7 +1199,7 @@ Public Overrides Function FetchList(ByVal filterArgs As Torvovia.Interfaces.IFil
 				"[dbo].[OrderLine].OrderLineID, " &
 				"[dbo].[OrderLine].LineNumber AS [Order Line] " &
 				"FROM [dbo].[SalesInvoiceLine] " &
-				" INNER JOIN dbo.[SalesInvoice] ON [dbo].[SalesInvoiceLine].[SalesInvoiceID] = dbo.[SalesInvoice].[SalesInvoiceDate]" &
+				" INNER JOIN dbo.[SalesInvoice] ON [dbo].[SalesInvoiceLine].[SalesInvoiceID] = dbo.[SalesInvoice].[SalesInvioceID]" &
 				" INNER JOIN dbo.[Product] ON [dbo].[SalesInvoiceLine].[ProductID] = dbo.[Product].[ProductId]" &
 				" INNER JOIN dbo.[OrderLine] ON [dbo].[SalesInvoiceLine].[OrderLineId] = dbo.[OrderLine].[OrderLineID]"
 			sqlOrderByFields = ""
@@ -1591,7 +1591,7 @@ Public Overrides Function ValidateRecord() As Generic.List(Of Torvovia.Interface
 	End If
 
 	'Product
-	If ProductId = 0 Then
+	If ProductId = 0 OrElse ProductId = -1 Then
 		datErrors.Add(New ValidateRecordResult(SalesInvoiceLine.DISPLAY_FIELDNAME, "Product must be specified."))
 	End If
 
@@ -1610,7 +1610,7 @@ Public Overrides Function ValidateRecord() As Generic.List(Of Torvovia.Interface
 	End If
 
 	'Order Line
-	If OrderLineId = 0 Then
+	If OrderLineId = 0 OrElse OrderLineId = -1 Then
 		datErrors.Add(New ValidateRecordResult("OrderLineId", "Order Line must be specified."))
 	End If
 	Return datErrors

@@ -596,9 +596,13 @@ Public Class SalesInvoiceLineBatchQuantities
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim iValue As Integer = CInt(checkedValues(i))
                         .ClearFilterParameters()
+                        .BatchId = iValue
+                        .SalesInvoiceLineId = parentIdValue
 
                         If Not Me.RecordExists(iFilterArgs) Then
                             Me.AddNew()
+                            Me.BatchId = iValue
+                            Me.SalesInvoiceLineId = parentIdValue
                             Dim iSaveResult As IMethodResult = Me.SaveRecord(False)
                             If iSaveResult.Result <> IMethodResult.MethodResultStatus.Success Then
                                 Return iSaveResult
@@ -608,7 +612,8 @@ Public Class SalesInvoiceLineBatchQuantities
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim iValue As Integer = CInt(unCheckedValues(i))
                         .ClearFilterParameters()
-                        .Id = iValue
+                        .BatchId = iValue
+                        .SalesInvoiceLineId = parentIdValue
 
                         If Me.RecordExists(iFilterArgs) Then
                             Me.EnforceDelete = True

@@ -568,11 +568,15 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                         Dim objectIdNo As Integer = CType(checkedValues(j), Integer)
 
                         .ClearFilterParameters()
+                        .SalesInvoiceId = parentIdNo
+                        .PalletTypeId = objectIdNo
                         ' Stops at the first failed save or delete and returns its result.
                         ' Records already added or removed in earlier iterations stay as they
                         ' are.
                         If Not RecordExists(myFilterArgs) Then
                             Me.AddNew()
+                            Me.SalesInvoiceId = parentIdNo
+                            Me.PalletTypeId = objectIdNo
                             Dim result As IMethodResult = Me.SaveRecord(False)
                             If result.Result <> IMethodResult.MethodResultStatus.Succeeded Then
                                 Return result
@@ -584,7 +588,8 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                         Dim objectIdNo As Integer = CType(unCheckedValues(j), Integer)
 
                         .ClearFilterParameters()
-                        .Id = objectIdNo
+                        .SalesInvoiceId = parentIdNo
+                        .PalletTypeId = objectIdNo
                         If RecordExists(myFilterArgs) Then
                             EnforceDelete = True
                             Dim result As IMethodResult = DeleteRecordsByFilterArguments(myFilterArgs, False, True)
@@ -1055,7 +1060,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                 sGroupBySql = ""
                 sOrderBySql = ""
                 sTheSelect = "SELECT  " & TABLE_NAME & ".SalesInvoicePalletSummaryID As [ID], [dbo].[SalesInvoice].SalesInvoiceDate AS [Sales Invoice] FROM " & TABLE_NAME & _
-                    "  LEFT OUTER JOIN [dbo].[SalesInvoice] ON " & TABLE_NAME & ".SalesInvoiceID = [dbo].[SalesInvoice].SalesInvoiceDate"
+                    "  LEFT OUTER JOIN [dbo].[SalesInvoice] ON " & TABLE_NAME & ".SalesInvoiceID = [dbo].[SalesInvoice].SalesInvioceID"
                 sOrderBySql = " ORDER BY dbo.SalesInvoice.SalesInvoiceDate ASC"
             Case Else
                 Throw New SystemException("filterArgs.OptionalStringArgument not supported.")
@@ -1096,7 +1101,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
                 ", " & TABLE_NAME & "." & FieldNames.ChargeRate & " AS [Charge Rate]" & _
                 ", " & TABLE_NAME & "." & FieldNames.DeletedDate & " AS [Deleted Date]" & _
                 ", " & TABLE_NAME & "." & FieldNames.ConcurTimeStamp & " AS [Concur Time Stamp] FROM " & TABLE_NAME & _
-                  "  INNER JOIN dbo.[SalesInvoice] ON " & TABLE_NAME & ".[" & FieldNames.SalesInvoiceId & "] = " & "dbo.[SalesInvoice]" & ".[SalesInvoiceDate]" & _
+                  "  INNER JOIN dbo.[SalesInvoice] ON " & TABLE_NAME & ".[" & FieldNames.SalesInvoiceId & "] = " & "dbo.[SalesInvoice]" & ".[SalesInvioceID]" & _
                   " INNER JOIN dbo.[PalletType] ON " & TABLE_NAME & ".[" & FieldNames.PalletTypeId & "] = " & "dbo.[PalletType]" & ".[PalletTypeID]"
                 sGroupBySql = ""
             Case Else

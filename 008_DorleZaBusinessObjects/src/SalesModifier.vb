@@ -741,6 +741,7 @@ Public Class SalesModifier
                     For l As Integer = 0 To checkedValues.Length - 1
                         Dim value As Integer = CInt(checkedValues(l))
                         .ClearFilterParameters()
+                        .Id("=") = value
 
                         If Not RecordExists(args) Then
                             AddNew()

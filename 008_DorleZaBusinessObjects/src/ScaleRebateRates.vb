@@ -384,7 +384,7 @@ Public Class ScaleRebateRates
         ' Quick exit if no changes
         If Not HasChanges Then Return New MethodResult(IMethodResult.MethodResultStatus.OK)
 
-        Dim dbCommand As DbCommand
+        Dim dbCommand As DbCommand = Nothing
 
         Try
             ' Saves the default table
@@ -427,6 +427,8 @@ Public Class ScaleRebateRates
         Catch ex As Exception
             ' Exceptions are returned as a failed result rather than rethrown.
             result = New MethodResult("Error Saving Scale Rebate Rates", ex)
+        Finally
+            If dbCommand IsNot Nothing Then dbCommand.Dispose()
         End Try
         Return result
     End Function

@@ -1508,8 +1508,9 @@ Public Class Season
         Dim sql As String = "SELECT MAX(ConcurTimeStamp) FROM Season"
         Dim db As Database = CType(mSysArgs, SystemArguments).Db
         Try
-            Dim myDbCommand As DbCommand = db.GetSqlStringCommand(sql)
-            Return Torvovia.Core.Data.ExecuteScalar(Of Byte())(mSysArgs, mDbTransaction, myDbCommand, Nothing)
+            Using myDbCommand As DbCommand = db.GetSqlStringCommand(sql)
+                Return Torvovia.Core.Data.ExecuteScalar(Of Byte())(mSysArgs, mDbTransaction, myDbCommand, Nothing)
+            End Using
         Catch ex As Exception
             Throw ex
         End Try

@@ -571,7 +571,8 @@ Partial Public Class SecurityGroupFunctionalityObject
             For i = 0 To unCheckedValues.Length - 1
                 Dim recordId As Integer = unCheckedValues(i)
                 .ClearFilterParameters()
-                .Id("=") = recordId
+                .SecurityGroupFunctionalityId("=") = parentKey
+                .ObjectId("=") = recordId
 
                 ' Only delete the record if it exists
                 If RecordExists(filterArgs) = True Then
@@ -691,9 +692,11 @@ Partial Public Class SecurityGroupFunctionalityObject
         Dim validateRecordResults As New List(Of Torvovia.Interfaces.IValidateRecordResult)
 
         ' All mandatory fields must be entered
-        If Me.SecurityGroupFunctionalityId = Nothing Then validateRecordResults.Add(New Torvovia.Core.ValidateRecordResult(DISPLAY_FIELDNAME, "Security Group Functionality must be specified."))
-        If Me.AttributeTypeId = Nothing Then validateRecordResults.Add(New Torvovia.Core.ValidateRecordResult("AttributeTypeId", "Attribute Type must be specified."))
-        If Me.ObjectId = -1 Then validateRecordResults.Add(New Torvovia.Core.ValidateRecordResult("ObjectId", "Object must be specified."))
+        If Me.SecurityGroupFunctionalityId <= 0 Then validateRecordResults.Add(New Torvovia.Core.ValidateRecordResult(DISPLAY_FIELDNAME, "Security Group Functionality must be specified."))
+        If Me.AttributeTypeId <= 0 Then validateRecordResults.Add(New Torvovia.Core.ValidateRecordResult("AttributeTypeId", "Attribute Type must be specified."))
+        ' ObjectId 0 is a stored grant meaning "all objects of this attribute type"
+        ' (WebPortalSecurityArgsBuilder applies no filter for a lone 0), so only -1 is unset.
+        If Me.ObjectId < 0 Then validateRecordResults.Add(New Torvovia.Core.ValidateRecordResult("ObjectId", "Object must be specified."))
         Return validateRecordResults
     End Function
 

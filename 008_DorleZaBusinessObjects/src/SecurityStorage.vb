@@ -570,6 +570,7 @@ Partial Public Class SecurityStorage
                         Dim t As Integer = CInt(checkedValues(i))
 
                         .ClearFilterParameters()
+                        .Id = t
 
                         If RecordExists(filterArgs) = False Then
                             AddNew()

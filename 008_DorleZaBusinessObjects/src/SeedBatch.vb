@@ -1190,28 +1190,28 @@ Public Class SeedBatch
         If SeedingDate = Torvovia.Interfaces.Constants.EmptyDateValue Then
             errors.Add(New ValidateRecordResult("SeedingDate", "Seeding Date must be specified."))
         End If
-        If SupplierId = Nothing Then
+        If SupplierId = Nothing OrElse SupplierId = -1 Then
             errors.Add(New ValidateRecordResult("SupplierId", "Supplier must be specified."))
         End If
-        If VarietyId = Nothing Then
+        If VarietyId = Nothing OrElse VarietyId = -1 Then
             errors.Add(New ValidateRecordResult("VarietyId", "Variety must be specified."))
         End If
-        If SubVarietyId = Nothing Then
+        If SubVarietyId = Nothing OrElse SubVarietyId = -1 Then
             errors.Add(New ValidateRecordResult("SubVarietyId", "Sub Variety must be specified."))
         End If
         If QuantitySeeded = Nothing Then
             errors.Add(New ValidateRecordResult("QuantitySeeded", "Quantity Seeded must be specified."))
         End If
-        If PackTypeId = Nothing Then
+        If PackTypeId = Nothing OrElse PackTypeId = -1 Then
             errors.Add(New ValidateRecordResult("PackTypeId", "Pack Type must be specified."))
         End If
         If GerminationDate = Torvovia.Interfaces.Constants.EmptyDateValue Then
             errors.Add(New ValidateRecordResult("GerminationDate", "Germination Date must be specified."))
         End If
-        If SupplierModuleId = Nothing Then
+        If SupplierModuleId = Nothing OrElse SupplierModuleId = -1 Then
             errors.Add(New ValidateRecordResult("SupplierModuleId", "Supplier Module must be specified."))
         End If
-        If PlantingTableId = Nothing Then
+        If PlantingTableId = Nothing OrElse PlantingTableId = -1 Then
             errors.Add(New ValidateRecordResult("PlantingTableId", "Planting Table must be specified."))
         End If
         Return errors

@@ -810,15 +810,15 @@ Public Class SeedBatchToPicker
 
 #Region " Validation "
     ''' <summary>
-    ''' Only 0 counts as missing for either id.
+    ''' Zero or a negative value, such as the column default -1, counts as missing for either id.
     ''' </summary>
     Public Overrides Function ValidateRecord() As System.Collections.Generic.List(Of IValidateRecordResult)
         Dim errors As New List(Of IValidateRecordResult)
 
-        If Me.SeedBatchId = 0 Then
+        If Me.SeedBatchId <= 0 Then
             errors.Add(New ValidateRecordResult(Me.DISPLAY_FIELDNAME, "Seed Batch must be specified."))
         End If
-        If Me.PickerId = 0 Then
+        If Me.PickerId <= 0 Then
             errors.Add(New ValidateRecordResult("PickerId", "Picker must be specified."))
         End If
 

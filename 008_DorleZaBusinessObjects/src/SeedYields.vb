@@ -696,11 +696,12 @@ Public Class SeedYields
 
 	' Return a collection of errors (string) describing any invalid data, empty string returned if no error(s).
 	Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
-		' Only the three ids are checked here, and 0 counts as not chosen. Uniqueness and
+		' Only the three ids are checked here, and 0 (or -1, the sub variety column default)
+		' counts as not chosen. Uniqueness and
 		' concurrency are checked in ValidateRecordUsingDatabase.
 		Dim errorCollection As New List(Of IValidateRecordResult)
 
-		If Me.SubVarietyId = 0 Then
+		If Me.SubVarietyId = 0 OrElse Me.SubVarietyId = -1 Then
 			errorCollection.Add(New ValidateRecordResult("SubVarietyId", "Sub Variety must be specified."))
 		End If
 		If Me.IssueGenerationId = 0 Then

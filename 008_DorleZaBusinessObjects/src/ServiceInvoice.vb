@@ -922,7 +922,7 @@ Public Class ServiceInvoice
 			Dim obj As New ServiceInvoiceLine(mSysArgs, mDbTransaction)
 			' Reads the lines through this object's transaction, so lines written in the same
 			' uncommitted transaction are visible.
-			Return obj.ListAsServiceInvoiceLinesByServiceInvoiceId(CInt(ID), Me.CreatedDateTime)
+			Return obj.ListAsServiceInvoiceLinesByServiceInvoiceId(CInt(ID), Date.Now)
 
 		End Get
 	End Property
@@ -2992,7 +2992,8 @@ Public Class ServiceInvoice
 						invoice.EnforceDelete = True
 						' EnforceDelete is set so that DeleteRecord and DeleteChildren act
 						' even when the deleted-date check would otherwise skip the record.
-						invoice.DeleteRecord(invoice.ID)
+						result = invoice.DeleteRecord(invoice.ID)
+						If result.Result <> IMethodResult.MethodResultStatus.Success Then Throw New Exception(result.ErrorMessage)
 					End If
 				Next
 			Next

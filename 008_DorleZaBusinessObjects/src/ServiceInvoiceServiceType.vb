@@ -905,7 +905,7 @@ Imports System.Runtime.Serialization
             .Id("<>") = CInt(Me.ID)
             '------------------------
 
-            If Me.RecordCount(filterArgs) > 0 Then
+            If Not Me.SkipDbUniquesness AndAlso Me.RecordCount(filterArgs) > 0 Then
                 errors.Add(New ValidateRecordResult(FieldNames.ServiceInvoiceServiceTypeCode, "A record with this Code already exists.  Note: Check for any deleted record(s) which may conflict and reactivate if necessary."))
             End If
             ' The timestamp is checked against OldId. For a new record OldId is 0.

@@ -681,6 +681,19 @@ Public Class ServiceInvoiceServiceTypePoorQualityLine
             coll.Add(New ValidateRecordResult(ServiceInvoiceServiceTypePoorQualityLine.FieldNames.MinimumPercentage, "The Minimum Percentage falls within another records percentage range."))
         End If
 
+        'Validate that this percentage range does not enclose an existing minimum and maximum range
+        Dim enclosedArgs As New ServiceInvoiceServiceTypePoorQualityLine.FilterArguments
+        With enclosedArgs
+            .ServiceInvoiceServiceTypeid = Me.ServiceInvoiceServiceTypeid
+            .MinimumPercentage(">=") = Me.MinimumPercentage
+            .MaximumPercentage("<=") = Me.MaximumPercentage
+            .Id("<>") = CType(Me.ID, Integer)
+        End With
+        result = db.OpenRecordByFilterArguments(enclosedArgs)
+        If result.Result = IMethodResult.MethodResultStatus.Complete Then
+            coll.Add(New ValidateRecordResult(ServiceInvoiceServiceTypePoorQualityLine.FieldNames.MinimumPercentage, "This percentage range encloses an existing range."))
+        End If
+
         Return coll
 
     End Function

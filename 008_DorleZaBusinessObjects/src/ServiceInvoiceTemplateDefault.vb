@@ -1016,7 +1016,7 @@ Imports System.Data.SqlClient
                     If broadCastEvents Then Broadcast(zalbeRexAction.Deleted, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' Only this SqlException error code is turned into the foreign key constraint
+                    ' Only this SqlException error number is turned into the foreign key constraint
                     ' message. Every other exception gets the generic message with the driver text
                     ' appended.
                     If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then

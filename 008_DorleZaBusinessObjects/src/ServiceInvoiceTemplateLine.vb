@@ -578,9 +578,9 @@ Public Class ServiceInvoiceTemplateLine
         Get
             Dim serviceInvoiceTemplateLineProduct = New ServiceInvoiceTemplateLineProduct(mSysArgs, mDbTransaction)
             ' A query runs each time this property is read; the list is not cached.
-            ' CreatedDateTime goes in the argument where ReActivateChildRecords passes a
-            ' deleted-date cutoff.
-            Return serviceInvoiceTemplateLineProduct.ListAsServiceInvoiceTemplateLineProductsByServiceInvoiceTemplateLineId(ID, CreatedDateTime)
+            ' The current time is the deleted-date cutoff, so soft-deleted products are left
+            ' out.
+            Return serviceInvoiceTemplateLineProduct.ListAsServiceInvoiceTemplateLineProductsByServiceInvoiceTemplateLineId(ID, Date.Now)
         End Get
     End Property
 
@@ -930,15 +930,15 @@ Public Class ServiceInvoiceTemplateLine
         Dim result As New List(Of IValidateRecordResult)
 
         ' For an Integer, comparing with Nothing is a test for 0.
-        If Me.ServiceInvoiceTemplateId = Nothing Then
+        If Me.ServiceInvoiceTemplateId = Nothing OrElse Me.ServiceInvoiceTemplateId = -1 Then
             result.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Service Invoice Template must be specified."))
         End If
 
-        If Me.ChargeMethodId = Nothing Then
+        If Me.ChargeMethodId = Nothing OrElse Me.ChargeMethodId = -1 Then
             result.Add(New ValidateRecordResult("ChargeMethodId", "Charge Method must be specified."))
         End If
 
-        If Me.ServiceInvoiceServiceTypeId = Nothing Then
+        If Me.ServiceInvoiceServiceTypeId = Nothing OrElse Me.ServiceInvoiceServiceTypeId = -1 Then
             result.Add(New ValidateRecordResult("ServiceInvoiceServiceTypeId", "Service Invoice Service Type must be specified."))
         End If
 

@@ -566,7 +566,7 @@ Imports System.ComponentModel
 	Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
 		Dim errors As New List(Of IValidateRecordResult)
 
-		If Me.ProductId = 0 Then
+		If Me.ProductId = 0 OrElse Me.ProductId = -1 Then
 			errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Product must be specified."))
 		End If
 		If Me.ServiceInvoiceTemplateLineId = 0 Then
@@ -649,7 +649,7 @@ Imports System.ComponentModel
 					End If
 					Return New MethodResult(IMethodResult.MethodResultStatus.Good)
 				Catch ex As Exception
-					' Only a SqlException with this exact error code gets the foreign-key
+					' Only a SqlException with this exact error number gets the foreign-key
 					' style message. Any other failure is reported with the raw exception
 					' text.
 					If TypeOf ex Is SqlException AndAlso CType(ex, SqlException).Number = 547 Then

@@ -39,7 +39,8 @@ Partial Public Class ReportDataFactory
       ' Quantity and TotalWeight are summed over the group, so rows of 40 and 60 give 100.
       newRow("Quantity") = grouping.Sum(Function(row) row.NzInt("Quantity"))
       newRow("TotalWeight") = grouping.Sum(Function(row) row.NzDec("TotalWeight"))
-      newRow("TotalPallets") = grouping.Count()
+      ' A pallet with several rows of the same produce is counted once.
+      newRow("TotalPallets") = grouping.Select(Function(row) row.NzStr("PalletNumber")).Distinct().Count()
       dt.Rows.Add(newRow)
     Next
 

@@ -553,7 +553,8 @@ Public Class ReworkRunLabourUnits
                     For idx = 0 To unCheckedValues.Length - 1
                         childKey = unCheckedValues(idx)
                         .ClearFilterParameters()
-                        .Id("=") = childKey
+                        .ReworkRunId("=") = ParentKey
+                        .LabourRoleId("=") = childKey
                         If RecordExists(filterArgs) = True Then
                             ' EnforceDelete stays set on this instance after the loop and affects
                             ' any later delete made through it.

@@ -125,4 +125,65 @@ Public Class DorleZaDatabaseTests
         Assert.True(saved.Result = IMethodResult.MethodResultStatus.Success, saved.ErrorMessage & saved.ToValidationString())
     End Sub
 
+    <Fact>
+    Public Sub AnInvoicesPalletSummaryIsListedWithItsInvoice()
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, _installed.Value.Result)
+        _app.SysArgs.AppUserId = 1
+        Dim invoice As New SalesInvoice(_app.SysArgs) With {.SalesInvoiceDate = #2026-05-04#, .DespatchId = 990601, .AppUserId = 1}
+        Dim saved As IMethodResult = invoice.SaveRecord()
+        Assert.True(saved.Result = IMethodResult.MethodResultStatus.Success, saved.ErrorMessage & saved.ToValidationString())
+        Dim palletType As New PalletType(_app.SysArgs) With {.PalletTypeCode = "PS6", .PalletTypeDescription = "Summary pallet"}
+        saved = palletType.SaveRecord()
+        Assert.True(saved.Result = IMethodResult.MethodResultStatus.Success, saved.ErrorMessage & saved.ToValidationString())
+        Dim line As New SalesInvoicePalletSummary(_app.SysArgs) With {.SalesInvoiceId = CInt(invoice.ID), .PalletTypeId = CInt(palletType.ID), .Quantity = 2}
+        saved = line.SaveRecord()
+        Assert.True(saved.Result = IMethodResult.MethodResultStatus.Success, saved.ErrorMessage & saved.ToValidationString())
+
+        Dim ofInvoice As New SalesInvoicePalletSummary.FilterArguments
+        ofInvoice.SalesInvoiceId("=") = CInt(invoice.ID)
+        Assert.Equal(1, CType(New SalesInvoicePalletSummary(_app.SysArgs).FetchList(ofInvoice), DataTable).Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub EditingATemplateWithoutTouchingItsGradersKeepsItsGraderLinks()
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, _installed.Value.Result)
+        _app.SysArgs.AppUserId = 1
+        Dim template As New ProductionPlanTemplate(_app.SysArgs) With {.ProductionPlanTemplateCode = "TPL1"}
+        template.GraderIds = {3, 4}
+        Dim saved As IMethodResult = template.SaveRecord()
+        Assert.True(saved.Result = IMethodResult.MethodResultStatus.Success, saved.ErrorMessage & saved.ToValidationString())
+
+        Dim edited As New ProductionPlanTemplate(_app.SysArgs)
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, edited.OpenRecord(template.ID).Result)
+        edited.ProductionPlanTemplateCode = "TPL1B"
+        saved = edited.SaveRecord()
+        Assert.True(saved.Result = IMethodResult.MethodResultStatus.Success, saved.ErrorMessage & saved.ToValidationString())
+
+        Dim reread As New ProductionPlanTemplate(_app.SysArgs)
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, reread.OpenRecord(template.ID).Result)
+        Assert.Equal({3, 4}, reread.GraderIds.OrderBy(Function(g) g).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub ATemplateLinesProductListLeavesOutARemovedProduct()
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, _installed.Value.Result)
+        _app.SysArgs.AppUserId = 1
+        Dim template As New ServiceInvoiceTemplate(_app.SysArgs) With {.ServiceInvoiceTemplateCode = "T1", .ServiceInvoiceTemplateDescription = "T1", .ServiceInvoiceTypeId = 1}
+        Dim saved As IMethodResult = template.SaveRecord()
+        Assert.True(saved.Result = IMethodResult.MethodResultStatus.Success, saved.ErrorMessage & saved.ToValidationString())
+        Dim line As New ServiceInvoiceTemplateLine(_app.SysArgs) With {.ServiceInvoiceTemplateId = CInt(template.ID), .ChargeMethodId = 1, .ServiceInvoiceServiceTypeId = 1001}
+        saved = line.SaveRecord()
+        Assert.True(saved.Result = IMethodResult.MethodResultStatus.Success, saved.ErrorMessage & saved.ToValidationString())
+        Dim productIds As Integer() = {1, 2}.Select(Function(productId)
+                                                      Dim item As New ServiceInvoiceTemplateLineProduct(_app.SysArgs) With {.ServiceInvoiceTemplateLineId = CInt(line.ID), .ProductId = productId}
+                                                      Dim itemSaved As IMethodResult = item.SaveRecord()
+                                                      Assert.True(itemSaved.Result = IMethodResult.MethodResultStatus.Success, itemSaved.ErrorMessage & itemSaved.ToValidationString())
+                                                      Return CInt(item.ID)
+                                                  End Function).ToArray()
+        Dim removed As IMethodResult = New ServiceInvoiceTemplateLineProduct(_app.SysArgs).DeleteRecord(productIds(0))
+        Assert.True(removed.Result = IMethodResult.MethodResultStatus.Success, removed.ErrorMessage)
+
+        Assert.Equal({2}, line.ServiceInvoiceTemplateLineProducts.Select(Function(p) p.ProductId).ToArray())
+    End Sub
+
 End Class

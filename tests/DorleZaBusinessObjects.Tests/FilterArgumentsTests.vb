@@ -19,4 +19,22 @@ Public Class FilterArgumentsTests
         Assert.Equal("APL", creditArgs.ProductCode)
     End Sub
 
+    <Fact>
+    Public Sub AReportCriterionReadsBackUnderTheKeyItsSetterUsedAndAnOptionSwitchedOffIsNotPrinted()
+        Dim receipts As New ReportDataFactory.InwardsReceiptReportCriteriaArguments
+        receipts.ShowDetails = True
+        receipts.ShowDetails = False
+        Assert.False(receipts.ShowDetails)
+        Assert.DoesNotContain("ShowDetail", receipts.GetFilterParametersDescription())
+
+        Dim pallets As New ReportDataFactory.OptimisedPalletReportCriteriaArguments
+        pallets.SetPackProductColourIds(New List(Of Object) From {5}, New List(Of Object) From {"RED"})
+        Assert.Equal(New Object() {5}, pallets.PackProductColourIds.ToArray())
+
+        Dim batches As New ReportDataFactory.BatchSummaryCriteriaArguments
+        batches.FromHarvestDate = #2026-03-01#
+        Assert.Equal(#2026-03-01#, batches.FromHarvestDate)
+        Assert.Contains("[HarvestDate] >= @HarvestDate_From", Torvovia.Core.Data.CreateWhereFromArrayList(batches))
+    End Sub
+
 End Class

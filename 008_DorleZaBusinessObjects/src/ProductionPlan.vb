@@ -54,11 +54,10 @@ Public Class ProductionPlan
 
     End Function
     ''' <summary>
-    ''' Holds the complete set of grader ids wanted after the next save. Every constructor
-    ''' starts it as an empty list.
+    ''' Holds the complete set of grader ids wanted after the next save. It stays Nothing until
+    ''' GraderIds is assigned, so a save that never assigned it leaves the links alone.
     ''' </summary>
     Private Property GraderIdsNew As IEnumerable(Of Integer)
-    Private graderIdsAssigned As Boolean
 
     ''' <summary>
     ''' The getter reads the grader links stored in the database, not the pending set.
@@ -78,7 +77,6 @@ Public Class ProductionPlan
             ' each id missing from it but linked in the database is deleted, and each id in it
             ' but not linked is added.
             GraderIdsNew = value
-            graderIdsAssigned = True
         End Set
     End Property
 
@@ -686,14 +684,14 @@ Public Class ProductionPlan
                 ' written, audited, accepted and broadcast. A new plan therefore already has
                 ' its identity id when the links are inserted.
                 Dim existingGraders As IEnumerable(Of Integer) = Me.GraderIds
-                Dim selectedGraders As IEnumerable(Of Integer) = Me.GraderIdsNew
+                Dim selectedGraders As IEnumerable(Of Integer) = If(Me.GraderIdsNew, existingGraders)
 
                 ' Except yields distinct values, so duplicate ids in the assigned set create
                 ' only one link. Example: assigned {2, 2, 5} with stored {5, 7} gives added
                 ' {2} and removed {7}.
                 Dim added = selectedGraders.Except(existingGraders)
                 Dim removed = existingGraders.Except(selectedGraders)
-                If graderIdsAssigned AndAlso added.Count + removed.Count > 0 Then
+                If added.Count + removed.Count > 0 Then
                     For Each graderId As Integer In added
                         Dim ppg As ProductionPlanToGrader = New ProductionPlanToGrader(mSysArgs, mDbTransaction)
                         ppg.AddNew()
@@ -797,11 +795,11 @@ Public Class ProductionPlan
     Public Overrides ReadOnly Property HasChanges As Boolean
         Get
             Dim existingGraders As IEnumerable(Of Integer) = Me.GraderIds
-            Dim selectedGraders As IEnumerable(Of Integer) = Me.GraderIdsNew
+            Dim selectedGraders As IEnumerable(Of Integer) = If(Me.GraderIdsNew, existingGraders)
 
             Dim added = selectedGraders.Except(existingGraders)
             Dim removed = existingGraders.Except(selectedGraders)
-            If graderIdsAssigned AndAlso added.Count + removed.Count > 0 Then
+            If added.Count + removed.Count > 0 Then
                 Return True
             End If
             Return MyBase.HasChanges
@@ -2130,25 +2128,21 @@ Public Class ProductionPlan
 
     Public Sub New()
 
-        GraderIdsNew = New List(Of Integer)
     End Sub
 
     Public Sub New(sysArgs As ISystemArguments)
 
         MyBase.New(sysArgs)
-        GraderIdsNew = New List(Of Integer)
     End Sub
 
     Public Sub New(transaction As DbTransaction)
 
         MyBase.New(transaction)
-        GraderIdsNew = New List(Of Integer)
     End Sub
 
     Public Sub New(sysArgs As ISystemArguments, transaction As DbTransaction)
 
         MyBase.New(sysArgs, transaction)
-        GraderIdsNew = New List(Of Integer)
     End Sub
 
     ' -------------------------------------------------------------------------------------------------------------------

@@ -137,24 +137,19 @@ Public Class RadQueryBuilder
     ''' </summary>
     Private Sub SelectAllEx()
         'Select all of the _baseTable fields and add them to the _fields list
-        Array.ForEach(Of String)(_baseTable.GetFieldNames(), _
-            Sub(f As String) AddFieldOnce(_baseTable.TableName, f))
+        [Select](_baseTable, _baseTable.GetFieldNames())
 
         'Loop Through each foreign key joined object, selecting all of their fields.
         For Each bc In _foreignTables.Keys
-            Array.ForEach(Of String)(bc.GetFieldNames(), _
-                    Sub(f As String) AddFieldOnce(bc.TableName, f))
+            [Select](bc, bc.GetFieldNames())
         Next bc
     End Sub
 
-    Private Sub AddFieldOnce(tableName As String, fieldName As String)
-        Dim bf As New Field With {.TableName = tableName, .FieldName = fieldName}
-        If Not _fields.Contains(bf) Then _fields.Add(bf)
-    End Sub
-
     Public Function [Select](Of T As BaseBusinessClass)(fieldList As IEnumerable(Of String)) As RadQueryBuilder
-        Dim business As BaseBusinessClass = CreateBusinessObjectInstance(Of T)()
+        Return [Select](CreateBusinessObjectInstance(Of T)(), fieldList)
+    End Function
 
+    Private Function [Select](business As BaseBusinessClass, fieldList As IEnumerable(Of String)) As RadQueryBuilder
         'Loop through each field and add a field object for TableName.FieldName to the list, 
         'however don't add a duplicate field to the list.
         For Each f In fieldList

@@ -40,6 +40,8 @@ Public Class TcpIpCommsHandler
       ' VB array bounds are upper bounds, so this buffer holds 1025 bytes.
       Dim messageReceived As Byte() = New Byte(1024) {}
       Dim bytesReceived As Int32 = _NetworkStream.Read(messageReceived, 0, messageReceived.Length)
+      ' A zero-byte read means the scale closed the connection.
+      If bytesReceived = 0 Then Exit While
       Dim ReceivedString As String = Encoding.GetEncoding("Windows-1252").GetString(messageReceived, 0, bytesReceived)
 
       If ReceivedString.Length > 0 Then
@@ -56,9 +58,15 @@ Public Class TcpIpCommsHandler
   ''' </summary>
   Public Overloads Function InitDevice() As Torvovia.Interfaces.IMethodResult _
     Implements Interfaces.IHardwarePeripheralCommsHandler.InitDevice
+    If _Socket IsNot Nothing Then _Socket.Dispose()
     _Socket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
     _EndPoint = New System.Net.IPEndPoint(Net.IPAddress.Parse(Config.IpAddress), Config.IpPort)
-    _Socket.Connect(_EndPoint)
+    Try
+      _Socket.Connect(_EndPoint)
+    Catch
+      _Socket.Dispose()
+      Throw
+    End Try
     _NetworkStream = New System.Net.Sockets.NetworkStream(_Socket)
 
     ' Reset so that listening can restart after StopListening.
@@ -84,8 +92,8 @@ Public Class TcpIpCommsHandler
 #Region " IHardwarePeripheralCommsHandler "
 
   ''' <summary>
-  ''' Returns only once Break is seen between reads or a read throws, so the caller's thread is held
-  ''' for the whole session.
+  ''' Returns only once Break is seen between reads, the scale closes the connection (a zero-byte
+  ''' read) or a read throws, so the caller's thread is held for the whole session.
   ''' </summary>
   Public Sub StartListening() _
     Implements Interfaces.IHardwarePeripheralCommsHandler.StartListening

@@ -33,7 +33,7 @@ Public Class TcpIpPrintLogger
         sysArgs.LogErrorToFile(
             Application.SessionCache.TcpIpPrintErrorLogFullFilePath,
             True,
-            $"{Now.ToString("dd/MM/yyyy hh:mm:ss")} {message}")
+            $"{Now.ToString("dd/MM/yyyy HH:mm:ss")} {message}")
 
     End Sub
 End Class

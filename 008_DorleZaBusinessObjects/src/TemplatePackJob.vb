@@ -3986,9 +3986,9 @@ Partial Public Class TemplatePackJob
         Get
 
             Dim jobs As New TemplatePackJobPalletIndicator(mSysArgs, mDbTransaction)
-            ' The record's CreatedDateTime is used as the deleted-date cutoff for the
-            ' indicator list.
-            Return jobs.ListAsTemplatePackJobPalletIndicatorsByTemplatePackJobId(CInt(ID), CreatedDateTime)
+            ' Now is used as the deleted-date cutoff, so indicators removed from the template
+            ' are not listed (or copied to new pack jobs).
+            Return jobs.ListAsTemplatePackJobPalletIndicatorsByTemplatePackJobId(CInt(ID), Now)
 
         End Get
     End Property
@@ -4225,7 +4225,10 @@ Partial Public Class TemplatePackJob
             newIndicator.AddNew()
             newIndicator.PackJobId = packjobId
             newIndicator.PalletIndicatorId = templateIndicator.PalletIndicatorId
-            newIndicator.SaveRecord()
+            Dim saveResult As IMethodResult = newIndicator.SaveRecord()
+            If saveResult.Result <> IMethodResult.MethodResultStatus.Successful Then
+                Throw New Exception(saveResult.ErrorMessage)
+            End If
         Next
         newIndicator = Nothing
     End Sub

@@ -956,11 +956,12 @@ Partial Public Class ThroughputTypeComponentRate
         Dim errors As New List(Of IValidateRecordResult)
         'Validations affecting this object
 
-        If ThroughputTypeId = 0 Then errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Throughput Type must be specified."))
-        ' Each missing reference adds its own error, so one call reports all of them. Only 0
-        ' counts as missing here.
+        If ThroughputTypeId <= 0 Then errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Throughput Type must be specified."))
+        ' Each missing reference adds its own error, so one call reports all of them. An id of 0
+        ' or below, such as the -1 column default, counts as missing for the type and variety.
+        ' Grade -1 is the seeded 'N/A' grade, so only 0 counts as missing for the grade.
         If ThroughputComponentId = 0 Then errors.Add(New ValidateRecordResult("ThroughputComponentId", "Throughput Component must be specified."))
-        If VarietyId = 0 Then errors.Add(New ValidateRecordResult("VarietyId", "Variety must be specified."))
+        If VarietyId <= 0 Then errors.Add(New ValidateRecordResult("VarietyId", "Variety must be specified."))
         If GradeId = 0 Then errors.Add(New ValidateRecordResult("GradeId", "Grade must be specified."))
         ' Only a zero ChargeRate is rejected; negative values pass. CostRate is not checked, so
         ' zero is allowed.

@@ -2030,7 +2030,7 @@ Public Class TransHeader
                     _transPackagingMaterialInventory = New List(Of TransPackagingMaterialInventory)
                 Else
                     Dim table As New TransPackagingMaterialInventory(mSysArgs, mDbTransaction)
-                    _transPackagingMaterialInventory = table.ListAsTransPackagingMaterialInventorysByTransHeaderId(0, Now)
+                    _transPackagingMaterialInventory = table.ListAsTransPackagingMaterialInventorysByTransHeaderId(Me.ID, Now)
                 End If
             End If
             Return _transPackagingMaterialInventory

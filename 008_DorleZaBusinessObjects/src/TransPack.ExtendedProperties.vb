@@ -517,8 +517,8 @@ Partial Public Class TransPack
                 _packrunChargeType.AddNew()
             End If
             With _packrunChargeType
-                If .ID <> PackrunChargeTypeId Or IsDBNull(PackrunChargeTypeId) Then
-                    If PackrunChargeTypeId = -1 Then
+                If .ID <> If(PackrunChargeTypeId, -1) Then
+                    If If(PackrunChargeTypeId, -1) = -1 Then
                         .AddNew()
                     Else
                         Dim openResult As IMethodResult = .OpenRecord(PackrunChargeTypeId)
@@ -674,7 +674,7 @@ Partial Public Class TransPack
             End If
         End Get
         Set(value As Nullable(Of Boolean))
-            mDataRow.Item("FairTrade") = value
+            mDataRow.Item("FairTrade") = If(value.HasValue, CObj(value.Value), DBNull.Value)
         End Set
     End Property
     <DisplayName("Printing Station Area")>

@@ -331,9 +331,11 @@ Partial Public Class TransPack
 
         ' Packrun Manager
         Dim runPackTransactionArgs As New vw_TransPackPackrunPackagingUsage.FilterArguments
-        ' This query gets no packrun filter even when packrunId is given. Only the tracking flag
-        ' depends on packrunId.
+        ' A packrunId of 0 or less means no packrun filter, and all packruns are included.
         runPackTransactionArgs.TransactionDate(">") = bulkTransDate
+        If packrunId > 0 Then
+            runPackTransactionArgs.PackrunId("=") = packrunId
+        End If
         runPackTransactions = (New vw_TransPackPackrunPackagingUsage(mSysArgs, mDbTransaction)).ListAsDataTable(runPackTransactionArgs, packrunId > 0 AndAlso Registry.AppReg(mSysArgs).TrackPackagingByBatchAndLocation)
 
         ' Tipped usage is added only for the whole-site calculation. A single-packrun call returns

@@ -39,10 +39,10 @@ Partial Public Class TransPallet
                 _debitNote.AddNew()
             End If
             With _debitNote
-                If (.ID Is Nothing And Not IsDBNull(DebitNoteId)) OrElse CType(.ID, Integer) <> CType(DebitNoteId, Integer) Then
+                If (.ID Is Nothing AndAlso DebitNoteId.HasValue) OrElse CType(.ID, Integer) <> DebitNoteId.GetValueOrDefault(-1) Then
                     ' -1 means no debit note. A blank new record is returned instead of
                     ' querying.
-                    If DebitNoteId = CInt(-1) Then
+                    If DebitNoteId.GetValueOrDefault(-1) = CInt(-1) Then
                         .AddNew()
                     Else
                         Dim myResult As IMethodResult = .OpenRecord(DebitNoteId)

@@ -247,7 +247,7 @@ Partial Public Class TransPallet
             With _sourcePallet
                 ' The pallet is reopened only when this condition holds. Otherwise the cached
                 ' pallet is returned as it stands.
-                If .ID = Nothing And CInt(.ID) <> SourcePalletId Then
+                If .ID = Nothing OrElse CInt(.ID) <> SourcePalletId Then
                     ' Nothing compared with an Integer means 0 here. The column's own default of
                     ' -1 does not take this branch.
                     If SourcePalletId = Nothing Then

@@ -650,10 +650,11 @@ Partial Public Class TransactionManager
             ' A despatch that no longer exists is not deleted again, but the trans pack is still
             ' saved.
             If .RecordExists(transPack.DespatchId) Then
-                ' On a failed delete this returns False without setting errmsg, so the caller
-                ' reports failure with an empty message.
-                If .DeleteRecord(transPack.DespatchId, True, True).Result <> IMethodResult.MethodResultStatus.Success Then
-                    Return False
+                ' On a failed delete this throws with the delete error message, like the other
+                ' child steps.
+                Dim deleteResult As IMethodResult = .DeleteRecord(transPack.DespatchId, True, True)
+                If deleteResult.Result <> IMethodResult.MethodResultStatus.Success Then
+                    Throw New Exception(String.Format("Process_TransPack_DespatchDelete : {0}", deleteResult.ErrorMessage))
                 End If
                 ' The deleted notice is raised only after a successful delete.
                 mSysArgs.ObjectEvents.ObjectChanged("Despatch", IObjectEvents.zalbeRexAction.rObjectDeleted, transPack.DespatchId)

@@ -126,8 +126,9 @@ Partial Public Class TransactionManager
             End If
             Return True
         Catch ex As Exception
-            ' Exceptions thrown by the per-pack path end up here. errmsg keeps whatever value it
-            ' had before, so the caller may get False with no new message.
+            ' Exceptions thrown by the per-pack path end up here. Their message is passed back in
+            ' errmsg so the caller can report the cause.
+            errmsg = ex.Message
             Return False
         End Try
 

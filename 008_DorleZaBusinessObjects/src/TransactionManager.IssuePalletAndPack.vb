@@ -166,7 +166,10 @@ Partial Public Class TransactionManager
             Dim filterArguments As New ProductIssuePallet.FilterArguments
             filterArguments.PalletId("=") = tranPack.PalletId
             filterArguments.ProductIssueId("=") = tranPack.ProductIssueId
-            productIssuePallet.OpenRecordByFilterArguments(filterArguments)
+            result = productIssuePallet.OpenRecordByFilterArguments(filterArguments)
+            If result.Result <> IMethodResult.MethodResultStatus.Success Then
+                Throw New Exception(String.Format("Process_TransPack_IssuePack: {0}", result.ErrorMessage))
+            End If
             ' The pack link hangs off the pallet's link to the same issue, so that pallet must
             ' already be linked to this issue before its packs are issued.
             productIssuePack.ProductIssuePalletId = CInt(productIssuePallet.ID)

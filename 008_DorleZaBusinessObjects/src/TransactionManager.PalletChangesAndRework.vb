@@ -86,12 +86,12 @@ Partial Public Class TransactionManager
     Dim palletTemp As New PalletTemperature(mSysArgs, mDbTransaction)
     Dim palletTempFa As New PalletTemperature.FilterArguments
     ' There is one temperature record per pallet and temperature type. If it exists it is updated
-    ' or deleted; otherwise a new record is added.
+    ' or deleted; otherwise a new record is added, unless the request is a removal.
     palletTempFa.PalletId("=") = CType(myPallet.ID, Integer)
     palletTempFa.TemperatureTypeId("=") = transPal.TemperatureTypeId
     If palletTemp.OpenRecordByFilterArguments(palletTempFa).Result = IMethodResult.MethodResultStatus.Successful Then
       ' Only an existing record can be deleted. When no match is found, the branch below adds a
-      ' record.
+      ' record unless the request is a removal.
       If [remove] Then
         'Remove the record 
         palletTemp.EnforceDelete = True
@@ -110,7 +110,7 @@ Partial Public Class TransactionManager
           Throw New Exception(String.Format("Error saving pallet temperature record: {0}", methRes.ErrorMessage))
         End If
       End If
-    Else
+    ElseIf Not [remove] Then
       ' Add the temperature
       palletTemp.AddNew()
       palletTemp.PalletId = CType(myPallet.ID, Integer)

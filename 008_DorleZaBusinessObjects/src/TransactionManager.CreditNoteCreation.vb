@@ -113,12 +113,14 @@ Partial Public Class TransactionManager
         ' was.
         thisPack.PalletId = transPack.PalletId
         thisPack.PackStatusId = transPack.PackStatusId
-        If thisPack.SaveRecord().Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
+        mResult = thisPack.SaveRecord()
+        If mResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
             Throw New ArgumentException("Process_TransPack_CreditNotePalletCreation : Save Pack " + mResult.ErrorMessage)
         End If
 
 
-        If transPack.SaveRecord().Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
+        mResult = transPack.SaveRecord()
+        If mResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
             Throw New ArgumentException("Process_TransPack_CreditNotePalletCreation : Save TransPallet " + mResult.ErrorMessage)
         End If
 
@@ -146,7 +148,7 @@ Partial Public Class TransactionManager
 
         Dim pResult = thisPack.SaveRecord()
         If pResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
-            Throw New ArgumentException("Process_TransPack_CreditNoteCreation : Save Pack " + mResult.ErrorMessage)
+            Throw New ArgumentException("Process_TransPack_CreditNoteCreation : Save Pack " + pResult.ErrorMessage)
         End If
 
         'Update CreditNote Total
@@ -225,7 +227,7 @@ Partial Public Class TransactionManager
             cPack.CreditNoteLineId = processObjects.CreditNoteLine.ID
             pResult = cPack.SaveRecord()
             If pResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
-                Throw New ArgumentException("Process_TransPack_CreditNoteCreation : Save CreditPack " + mResult.ErrorMessage)
+                Throw New ArgumentException("Process_TransPack_CreditNoteCreation : Save CreditPack " + pResult.ErrorMessage)
             End If
 
             'Increment Credit Note total
@@ -237,7 +239,7 @@ Partial Public Class TransactionManager
                 pResult = .SaveRecord()
             End With
             If pResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
-                Throw New ArgumentException("Process_Transpack_CreditNoteCreation : Save CreditNote " + mResult.ErrorMessage)
+                Throw New ArgumentException("Process_Transpack_CreditNoteCreation : Save CreditNote " + pResult.ErrorMessage)
             End If
 
         Else
@@ -315,7 +317,7 @@ Partial Public Class TransactionManager
 
         Dim pResult = thisPack.SaveRecord()
         If pResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
-            Throw New ArgumentException("Process_TransPack_CreditNoteCreation : Save Pack " + mResult.ErrorMessage)
+            Throw New ArgumentException("Process_TransPack_CreditNoteCreation : Save Pack " + pResult.ErrorMessage)
         End If
 
         'Update CreditNote Total
@@ -409,7 +411,7 @@ Partial Public Class TransactionManager
                     cPack.CreditNoteLineId = processObjects.CreditNoteLine.ID
                     pResult = cPack.SaveRecord()
                     If pResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
-                        Throw New ArgumentException("Process_TransPack_CreditNoteCreation : Save CreditPack " + mResult.ErrorMessage)
+                        Throw New ArgumentException("Process_TransPack_CreditNoteCreation : Save CreditPack " + pResult.ErrorMessage)
                     End If
                 End If
 
@@ -421,7 +423,7 @@ Partial Public Class TransactionManager
                     pResult = .SaveRecord()
                 End With
                 If pResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
-                    Throw New ArgumentException("Process_Transpack_CreditNoteCreation : Save CreditNote " + mResult.ErrorMessage)
+                    Throw New ArgumentException("Process_Transpack_CreditNoteCreation : Save CreditNote " + pResult.ErrorMessage)
                 End If
             Else
                 ' Unlike the single-line path, this compares the date of the specific despatch
@@ -541,7 +543,8 @@ Partial Public Class TransactionManager
         thisPallet.LocationHeightId = -1
         thisPallet.LocationRoomAreaId = -1
 
-        If thisPallet.SaveRecord().Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
+        mResult = thisPallet.SaveRecord()
+        If mResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
             Throw New ArgumentException("Process_Transpallet_CreditNoteCreation : Save pallet " + mResult.ErrorMessage)
         End If
 
@@ -561,7 +564,8 @@ Partial Public Class TransactionManager
             cPallet.PalletId = transPallet.PalletId
             cPallet.CreditNoteId = transPallet.CreditNoteId
             cPallet.IsPartialReturn = transPallet.PartialReturn
-            If cPallet.SaveRecord().Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
+            mResult = cPallet.SaveRecord()
+            If mResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
                 Throw New ArgumentException("Process_Transpallet_CreditNoteCreation : Save Credit Pallet " + mResult.ErrorMessage)
             End If
         Else
@@ -606,7 +610,8 @@ Partial Public Class TransactionManager
             End If
         End If
 
-        If transPallet.SaveRecord().Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
+        mResult = transPallet.SaveRecord()
+        If mResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
             Throw New ArgumentException("Process_Transpallet_CreditNoteCreation : Save TransPallet " + mResult.ErrorMessage)
         End If
 

@@ -8,6 +8,7 @@ Imports Torvovia.Core.CoreExtensions
 Partial Public Class TransactionManager
 	Private debitLineQuantities As Dictionary(Of Integer, Integer)
 	Private debitLineBinIds As List(Of Integer)
+	Private debitLineBinKeys As HashSet(Of Tuple(Of Integer, Integer))
 
 
 	''' <summary>
@@ -30,6 +31,7 @@ Partial Public Class TransactionManager
 			' never carry over. Two calls on the same instance at once would share them.
 			debitLineQuantities = New Dictionary(Of Integer, Integer)()
 			debitLineBinIds = New List(Of Integer)()
+			debitLineBinKeys = New HashSet(Of Tuple(Of Integer, Integer))()
 
 			For Each pall In .TransPallet
 				pall.TransHeaderId = .ID
@@ -110,12 +112,12 @@ Partial Public Class TransactionManager
 		With processObjects.DebitNoteLine
 			lResult = .OpenRecord(debitNoteLine.ID)
 
-			' Once a pallet with pallet-level counting is recorded, later packs on that pallet add
-			' nothing. For example, 3 packs on one such pallet count as 1.
-			If debitLineBinIds.Contains(transPack.PalletId) Then
-				Return True
-			End If
+			' Once a pallet with pallet-level counting is recorded for a line, later packs of that
+			' line on that pallet add nothing. For example, 3 packs on one such pallet count as 1.
 			If .OrderLine.Product.HandlingUnit.CountUnitsAtPalletLevel Then
+				If Not debitLineBinKeys.Add(New Tuple(Of Integer, Integer)(debitNoteLine.ID, transPack.PalletId)) Then
+					Return True
+				End If
 				debitLineBinIds.Add(transPack.PalletId)
 			End If
 			If debitLineQuantities.ContainsKey(debitNoteLine.ID) Then
@@ -310,7 +312,7 @@ Partial Public Class TransactionManager
 			If processObjects.TransHeader.TransTypeId = DorleZaConstants.TransTypeIndex.Debit Then
 				processObjects.DebitNote.Total += totalAmount
 			Else
-				processObjects.DebitNote.Total -= totalAmount
+				processObjects.DebitNote.Total += totalAmount
 			End If
 
 			lResult = processObjects.DebitNote.SaveRecord()
@@ -409,7 +411,7 @@ Partial Public Class TransactionManager
 					.OrderLineId = orderLineId
 					.DebitNoteId = debitNoteId
 					.GstApplicable = transPack.First.GstApplicable
-					.Rate = 0
+					.Rate = dnRate
 				End If
 			Else
 				' Any type other than Debit removes quantity, and it needs the line to exist
@@ -422,7 +424,7 @@ Partial Public Class TransactionManager
 			If .OrderLine.Product.HandlingUnit.CountUnitsAtPalletLevel Then
 				' Pallet-level counting uses distinct pallets instead of packs. For example, 6
 				' packs on 2 pallets gives 2.
-				debitNoteLineQuantity = transPack.Select(Function(x) x.PalletId).Distinct().Count()
+				debitNoteLineQuantity = transPack.Select(Function(x) x.PalletId).Distinct().Count() * Math.Sign(debitNoteLineQuantity)
 			End If
 			.Quantity += debitNoteLineQuantity
 			' A line that reaches zero is deleted in bulk. A new line is saved now so its ID

@@ -67,7 +67,8 @@ Partial Public Class TransactionManager
           Dim debitPackFilter As New DebitPack.FilterArguments()
           debitPackFilter.PackId("=") = transPack.PackId
           debitPackFilter.DebitNoteLineId("=") = debitNoteLineId
-          .OpenRecordWithProperties(debitPackFilter, Nothing)
+          myError = .OpenRecordWithProperties(debitPackFilter, Nothing)
+          If myError.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then Throw New ArgumentException("Process_TransPack_DebitNoteCreation : Open DebitPack " & myError.ErrorMessage)
           ' Only marked here; removal happens when the debit pack list is processed.
           .EnforceDelete = True
           debitPackList.Add(myDebitPack)
@@ -163,10 +164,12 @@ Partial Public Class TransactionManager
       ' This is what moves the pack onto the returned pallet.
       .PalletId = transPack.PalletId
       .PackStatusId = transPack.PackStatusId
-      If .SaveRecord.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then Throw New ArgumentException("Process_TransPack_DebitNotePalletCreation : Save Pack " & myError.ErrorMessage)
+      myError = .SaveRecord
+      If myError.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then Throw New ArgumentException("Process_TransPack_DebitNotePalletCreation : Save Pack " & myError.ErrorMessage)
     End With
 
-    If transPack.SaveRecord.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then Throw New ArgumentException("Process_TransPack_DebitNotePalletCreation : Save TransPallet " & myError.ErrorMessage)
+    myError = transPack.SaveRecord
+    If myError.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then Throw New ArgumentException("Process_TransPack_DebitNotePalletCreation : Save TransPallet " & myError.ErrorMessage)
 
     Return True
 
@@ -195,7 +198,7 @@ Partial Public Class TransactionManager
       .PackStatusId = transPack.PackStatusId
       mySaveError = .SaveRecord
       If mySaveError.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then
-        Throw New ArgumentException("Process_TransPack_DebitNoteCreation : Save Pack " & myError.ErrorMessage)
+        Throw New ArgumentException("Process_TransPack_DebitNoteCreation : Save Pack " & mySaveError.ErrorMessage)
       End If
 
 
@@ -232,7 +235,7 @@ Partial Public Class TransactionManager
               .OrderLineId = transPack.DespatchOrderLineId
               .DebitNoteId = transPack.DebitNoteId
               .GstApplicable = transPack.GstApplicable
-              .Rate = 0
+              .Rate = debitRate
             End If
             ' For pallet-level handling units the quantity counts pallets, not packs: it grows
             ' only when no debit pack on this line is from this pallet yet. This pack's own debit
@@ -258,7 +261,7 @@ Partial Public Class TransactionManager
             .DebitNoteLineId = CType(processObjects.DebitNoteLine.Id, Integer)
             mySaveError = .SaveRecord
             If mySaveError.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then
-              Throw New ArgumentException("Process_TransPack_DebitNoteCreation : Save DebitPack " & myError.ErrorMessage)
+              Throw New ArgumentException("Process_TransPack_DebitNoteCreation : Save DebitPack " & mySaveError.ErrorMessage)
             End If
           End With
 
@@ -267,7 +270,7 @@ Partial Public Class TransactionManager
             .Total += debitRate
             mySaveError = .SaveRecord
             If mySaveError.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then
-              Throw New ArgumentException("Process_Transpack_DebitNoteCreation : Save DebitNote " & myError.ErrorMessage)
+              Throw New ArgumentException("Process_Transpack_DebitNoteCreation : Save DebitNote " & mySaveError.ErrorMessage)
             End If
           End With
         Else
@@ -337,7 +340,7 @@ Partial Public Class TransactionManager
       .PackStatusId = transPack.PackStatusId
       mySaveError = .SaveRecord
       If mySaveError.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then
-        Throw New ArgumentException("Process_TransPack_DebitNoteCreation : Save Pack " & myError.ErrorMessage)
+        Throw New ArgumentException("Process_TransPack_DebitNoteCreation : Save Pack " & mySaveError.ErrorMessage)
       End If
     End With
 
@@ -409,7 +412,7 @@ Partial Public Class TransactionManager
               mydebitPack.DebitNoteLineId = CType(processObjects.DebitNoteLine.Id, Integer)
               mySaveError = mydebitPack.SaveRecord()
               If mySaveError.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then
-                Throw New ArgumentException("Process_TransPack_DebitNoteCreation : Save DebitPack " & myError.ErrorMessage)
+                Throw New ArgumentException("Process_TransPack_DebitNoteCreation : Save DebitPack " & mySaveError.ErrorMessage)
               End If
             End If
 
@@ -418,7 +421,7 @@ Partial Public Class TransactionManager
               .Total += debitRate
               mySaveError = .SaveRecord
               If mySaveError.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then
-                Throw New ArgumentException("Process_Transpack_DebitNoteCreation : Save DebitNote " & myError.ErrorMessage)
+                Throw New ArgumentException("Process_Transpack_DebitNoteCreation : Save DebitNote " & mySaveError.ErrorMessage)
               End If
             End With
 
@@ -503,7 +506,8 @@ Partial Public Class TransactionManager
       .LocationColumnId = -1
       .LocationHeightId = -1
       .LocationRoomAreaId = -1
-      If .SaveRecord.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then
+      myError = .SaveRecord
+      If myError.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then
         Throw New ArgumentException("Process_Transpallet_DebitNoteCreation : Save pallet " & myError.ErrorMessage)
       End If
       ' Queued only after the pallet save succeeds, because a failed save throws first.
@@ -524,7 +528,8 @@ Partial Public Class TransactionManager
         ' DebitNoteId must hold a value here; .Value throws when it is empty.
         .DebitNoteId = transPallet.DebitNoteId.Value
         .IsPartialReturn = transPallet.PartialReturn
-        If .SaveRecord.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then
+        myError = .SaveRecord
+        If myError.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then
           Throw New ArgumentException("Process_Transpallet_DebitNoteCreation : Save Debit Pallet " & myError.ErrorMessage)
         End If
       Else
@@ -560,7 +565,8 @@ Partial Public Class TransactionManager
 
       End If
     End With
-    If transPallet.SaveRecord.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then
+    myError = transPallet.SaveRecord
+    If myError.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then
       Throw New ArgumentException("Process_Transpallet_DebitNoteCreation : Save TransPallet " & myError.ErrorMessage)
     End If
 

@@ -714,7 +714,10 @@ Partial Public Class TransactionManager
 				Return False
 			End If
 
-			RollUpPallet(errmsg, processObjects)
+			If Not RollUpPallet(errmsg, processObjects) Then
+				errmsg = String.Format("Error rolling up pallet: {0}", errmsg)
+				Return False
+			End If
 
 		End With
 

@@ -214,7 +214,9 @@ Partial Public Class TransactionManager
         ' Processing of roll up of workitem information to pallet item.
         ' This step aggregates the work item information to the pallet level or above
         If processObjects.TransHeader.TransTypeId = DorleZaConstants.TransTypeIndex.RollupPallet Then
-            RollUpPallet(errmsg, processObjects)
+            If Not RollUpPallet(errmsg, processObjects) Then
+                Return False
+            End If
         End If
 
         If processObjects.TransHeader.TransTypeId = DorleZaConstants.TransTypeIndex.PalletDispatch Then
@@ -270,7 +272,11 @@ Partial Public Class TransactionManager
             palletList.Add(myPallet)
             ' Cost calculation is queued here for each pallet, before the bulk update of the list
             ' has been run.
-            .QueuePalletPalletLinesForCostCalculation(MyTransPallet.PalletId)
+            With .QueuePalletPalletLinesForCostCalculation(MyTransPallet.PalletId)
+                If .Result <> IMethodResult.MethodResultStatus.Successful Then
+                    Throw New Exception("Process_TransPallet_BulkPalletDespatch : " & .ErrorMessage)
+                End If
+            End With
 
         End With
 
@@ -309,10 +315,10 @@ Partial Public Class TransactionManager
             Dim myFilter As New DespatchPallet.FilterArguments
             myFilter.PalletId("=") = MyTransPallet.PalletId
             Dim deallocatePalletItems = myDespatchPallet.ListAsDespatchPalletsByPalletId(MyTransPallet.PalletId, Now())
-            ' Selects, among the pallet's despatch links as at now, the one for this transaction's
-            ' despatch. That link is the one deleted below.
-            Dim lastDespatchPallet = deallocatePalletItems.Where(Function(t) t.DespatchId = MyTransPallet.DespatchId).FirstOrDefault()
-            If lastDespatchPallet.DespatchId <> MyTransPallet.DespatchId Then
+            ' Selects, among the pallet's despatch links as at now, the most recent one. It must be
+            ' for this transaction's despatch. That link is the one deleted below.
+            Dim lastDespatchPallet = deallocatePalletItems.OrderByDescending(Function(t) t.ID).FirstOrDefault()
+            If lastDespatchPallet Is Nothing OrElse lastDespatchPallet.DespatchId <> MyTransPallet.DespatchId Then
                 Throw New Exception("Process_TransPallet_PalletDespatch : " & "Cannot undespatch pallet. This is not the last despatch for this pallet")
             End If
 

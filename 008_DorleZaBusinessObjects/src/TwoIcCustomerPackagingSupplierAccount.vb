@@ -830,11 +830,11 @@ Public Class TwoIcCustomerPackagingSupplierAccount
         ' ValidateRecordUsingDatabase.
         errors = New List(Of IValidateRecordResult)
 
-        If CustomerId = 0 Then
+        If CustomerId <= 0 Then
             errors.Add(New ValidateRecordResult(FieldNames.CustomerId, "Customer must be specified."))
         End If
 
-        If PackagingMaterialSupplierId = 0 Then
+        If PackagingMaterialSupplierId <= 0 Then
             errors.Add(New ValidateRecordResult(FieldNames.PackagingMaterialSupplierId, "Packaging Material Supplier must be specified."))
         End If
 

@@ -1034,7 +1034,7 @@ Public Class UnitOfMeasure
 
 
     Public Function ListAsUnitOfMeasures() As List(Of UnitOfMeasure)
-        Return ListAsUnitOfMeasures(Nothing)
+        Return ListAsUnitOfMeasures(New UnitOfMeasure.FilterArguments())
     End Function
 
     Private Function ListAsUnitOfMeasures(ByVal filterArgs As IFilterArguments) As List(Of UnitOfMeasure)

@@ -138,9 +138,17 @@ Partial Public Class UserPalletCardPrinter
     End Function
 
     Public Shared Function SavePrinterForCurrentUser(ByVal sysArgs As ISystemArguments, ByVal dbTrans As System.Data.Common.DbTransaction, ByVal appUserId As Integer, ByVal palletCardFormatId As Integer, ByVal printerId As Integer) As IMethodResult
-        ' The object is saved as built from these three values. ThrowIfError throws on failure, so
-        ' a returned result is always Success.
-        Dim obj As New UserPalletCardPrinter(sysArgs, dbTrans) With {.AppUserId = appUserId, .PalletCardFormatId = palletCardFormatId, .PrinterId = printerId}
+        ' An existing record for this user and format is updated; otherwise one is built from these
+        ' three values. ThrowIfError throws on failure, so a returned result is always Success.
+        Dim obj As New UserPalletCardPrinter(sysArgs, dbTrans)
+        Dim filterArgs As New FilterArguments
+        filterArgs.AppUserId = appUserId
+        filterArgs.PalletCardFormatId = palletCardFormatId
+        If obj.OpenRecordWithProperties(filterArgs, New String() {"UserPalletCardPrinterId", DISPLAY_FIELDNAME, "PalletCardFormatId", FieldNames.PrinterId, "DeletedDate", "CreatedDateTime", "ConcurTimeStamp"}).IsSuccessful Then
+            obj.PrinterId = printerId
+        Else
+            obj = New UserPalletCardPrinter(sysArgs, dbTrans) With {.AppUserId = appUserId, .PalletCardFormatId = palletCardFormatId, .PrinterId = printerId}
+        End If
         obj.SaveRecord().ThrowIfError()
         Return New MethodResult(IMethodResult.MethodResultStatus.Success)
     End Function

@@ -471,9 +471,11 @@ Public Class Util
     'Converts a collection of Strings to or from PascalCasing
     '----------------------------------------------------------
     Public Shared Sub ConvertPascalCase(ByRef list As IEnumerable(Of String))
+        Dim converted As New List(Of String)
         For Each itm In list
-            Core.Util.ConvertPascalCase(itm)
+            converted.Add(Core.Util.ConvertPascalCase(itm))
         Next
+        list = converted
     End Sub
 
     '------------------------------------------
@@ -583,7 +585,7 @@ Public Class Util
     End Function
 
     Public Shared Function GetFileNameFromPath(path As String) As String
-        Dim rex As New Regex("[^\\/:*?" & Chr(34) & " <>|\r\n]+$")
+        Dim rex As New Regex("[^\\/:*?" & Chr(34) & "<>|\r\n]+$")
         Dim match = rex.Match(path)
         If match.Groups.Count = 0 Then Return String.Empty
         Return match.Value
@@ -687,17 +689,20 @@ Public Class Util
         connectionBuilder.DataSource = Path.GetDirectoryName(FilePath)
         connectionBuilder("Extended Properties") = "Text"
         Dim connectionString As String = connectionBuilder.ConnectionString
-        Dim sConnection As New OleDbConnection(connectionString)
-        sConnection.Open()
-        Dim command As New OleDbCommand(String.Format("SELECT * FROM [{0}]", fileName), sConnection)
-        Dim adapter As New OleDbDataAdapter()
-        adapter.SelectCommand = command
+        Using sConnection As New OleDbConnection(connectionString)
+            sConnection.Open()
+            Using command As New OleDbCommand(String.Format("SELECT * FROM [{0}]", fileName), sConnection)
+                Using adapter As New OleDbDataAdapter()
+                    adapter.SelectCommand = command
 
-        Dim result As New DataTable()
-        adapter.Fill(result)
-        sConnection.Close()
+                    Dim result As New DataTable()
+                    adapter.Fill(result)
+                    sConnection.Close()
 
-        Return result
+                    Return result
+                End Using
+            End Using
+        End Using
 
     End Function
 

@@ -37,7 +37,7 @@ Public Class WebPortalGridDataLoad
                 returnTable = Torvovia.Core.Data.ExecuteDataTable(sysArgs, Nothing, command)
             End Using
         Catch ex As Exception
-            returnTable = Nothing
+            Throw
         End Try
         Return returnTable
     End Function
@@ -65,7 +65,7 @@ Public Class WebPortalGridDataLoad
                 returnTable = Torvovia.Core.Data.ExecuteDataTable(sysArgs, Nothing, command)
             End Using
         Catch ex As Exception
-            returnTable = Nothing
+            Throw
         End Try
         Return returnTable
     End Function

@@ -177,7 +177,7 @@ Partial Public Class WebPortalUser
 
         Dim nullItem = dat.AsEnumerable.Where(Function(row) CType(row("ID"), Integer) = -1).FirstOrDefault
         If Not nullItem Is Nothing Then
-            nullItem("User") = "N/A"
+            nullItem("Username") = "N/A"
         End If
 
         Return dat

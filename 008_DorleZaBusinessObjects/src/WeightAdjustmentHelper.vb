@@ -44,6 +44,7 @@ Public Class WeightAdjustmentHelper
 		Dim tran As DbTransaction = Nothing
 		Dim tranMan As TransactionManager = Nothing
 		Dim transHeader As TransHeader = Nothing
+		Dim conn As DbConnection = Nothing
 
 		result = ValidateWeightData(weightData)
 		If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
@@ -53,7 +54,7 @@ Public Class WeightAdjustmentHelper
 
 		Try
 
-			Dim conn = _sysArgs.Db.CreateConnection
+			conn = _sysArgs.Db.CreateConnection
 			conn.Open()
 			tran = conn.BeginTransaction
 
@@ -130,11 +131,14 @@ Public Class WeightAdjustmentHelper
 
 		Catch ex As Exception
 
-			tran.Rollback()
+			If tran IsNot Nothing Then tran.Rollback()
 			If result.Result = IMethodResult.MethodResultStatus.Success Then
 				result = New MethodResult(IMethodResult.MethodResultStatus.Failure, "Unable to Save Weight Data: " & ex.Message)
 			End If
 
+		Finally
+			If tran IsNot Nothing Then tran.Dispose()
+			If conn IsNot Nothing Then conn.Dispose()
 		End Try
 
 		_sysArgs.ObjectEvents.CacheDrop()

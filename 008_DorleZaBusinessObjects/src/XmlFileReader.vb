@@ -16,8 +16,9 @@ Public Class XmlFileReader
                 Return New MethodResult(IMethodResult.MethodResultStatus.FileNotFound, $"Could not find the file at the specified location: {filePath}.")
             End If
 
-            Dim reader = XmlReader.Create(New FileStream(filePath, FileMode.Open, FileAccess.Read))
-            ds.ReadXml(reader)
+            Using stream As New FileStream(filePath, FileMode.Open, FileAccess.Read), reader = XmlReader.Create(stream)
+                ds.ReadXml(reader)
+            End Using
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
         Catch ex As Exception
             Return New MethodResult(IMethodResult.MethodResultStatus.Exception, ex.Message)

@@ -12,8 +12,8 @@ Imports System.IO
 Public Class XmlFileWriterBase
     Private _sysArgs As ISystemArguments
     ''' <summary>
-    ''' Filled by SchemaValidationEvent while Validate runs; holds every event reported on this
-    ''' instance.
+    ''' Filled by SchemaValidationEvent while Validate runs; holds the events reported by the
+    ''' latest validation on this instance.
     ''' </summary>
     Private Property ValidationErrors As List(Of ValidationEventArgs)
 
@@ -66,14 +66,14 @@ Public Class XmlFileWriterBase
     End Function
 
     Protected Function DateToXml(value As Date) As String
-        Return value.ToString("yyyy-MM-dd")
+        Return value.ToString("yyyy-MM-dd", System.Globalization.CultureInfo.InvariantCulture)
     End Function
 
     ''' <summary>
     ''' No offset is written, so the receiver reads this as a time without zone information.
     ''' </summary>
     Protected Function DateTimeToXml(value As Date) As String
-        Return value.ToString("yyyy-MM-dd'T'HH:mm:ss")
+        Return value.ToString("yyyy-MM-dd'T'HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
     End Function
 
 
@@ -110,6 +110,7 @@ Public Class XmlFileWriterBase
             End If
 
             xmlDoc.Schemas.Add(String.Empty, dictionaryFileLocation)
+            ValidationErrors.Clear()
             xmlDoc.Validate(xmlTransactionEventHandler)
 
             If ValidationErrors.Count = 0 Then
@@ -175,13 +176,13 @@ Public Class XmlFileWriterBase
             Dim submitResult = EdiCommunicationHelper.CommunicateWithHttpServer(url, username, password, xml, resultTransactionType, xmlResponse)
 
             ' xmlResponse is only assigned once the reply has parsed as XML. After a transport
-            ' or parse failure this gets an empty string, so the error is the fixed
-            ' no-response text rather than the exception message. A reply that
+            ' or parse failure this gets an empty string, and the error is the helper's
+            ' exception message. A reply that
             ' TransactionResult cannot read throws here and comes back as Exception.
             Dim response As New EdiCommunicationHelper.TransactionResult(xmlResponse)
 
             If submitResult.Result <> IMethodResult.MethodResultStatus.Success OrElse Not response.OK Then
-                Throw New Exception(response.ErrorMessage)
+                Throw New Exception(If(String.IsNullOrEmpty(xmlResponse), submitResult.ErrorMessage, response.ErrorMessage))
             End If
 
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
@@ -289,6 +290,11 @@ Public Class EdiCommunicationHelper
                 Return New MethodResult(IMethodResult.MethodResultStatus.Exception, xmlResponse)
             End If
 
+        Catch ex As System.Net.WebException
+            If ex.Response IsNot Nothing Then
+                ex.Response.Close()
+            End If
+            Return New MethodResult(IMethodResult.MethodResultStatus.Exception, ex.Message)
         Catch ex As Exception
             Return New MethodResult(IMethodResult.MethodResultStatus.Exception, ex.Message)
         Finally
@@ -353,6 +359,11 @@ Public Class EdiCommunicationHelper
             End If
 
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)
+        Catch ex As System.Net.WebException
+            If ex.Response IsNot Nothing Then
+                ex.Response.Close()
+            End If
+            Return New MethodResult(IMethodResult.MethodResultStatus.Exception, ex.Message)
         Catch ex As Exception
             Return New MethodResult(IMethodResult.MethodResultStatus.Exception, ex.Message)
         Finally

@@ -218,7 +218,13 @@ Public Class ZBulkInsertHelper
       End If
     Next
 
-    bulkHelper.BulkInsert(bulkData)
+    Try
+      bulkHelper.BulkInsert(bulkData)
+    Finally
+      If _dbTrans Is Nothing Then
+        dbConnSql.Dispose()
+      End If
+    End Try
 
   End Sub
 

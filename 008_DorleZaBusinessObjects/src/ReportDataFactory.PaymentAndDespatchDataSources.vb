@@ -40,8 +40,8 @@ Partial Public Class ReportDataFactory
 
         ' Rate is a weighted average, not the mean of line rates. For example, lines of 10 units
         ' for 20 and 50 units for 130 give 150 / 60 = 2.5, not the mean of 2.0 and 2.6. A group
-        ' whose quantities sum to zero makes SQL Server raise a divide-by-zero error.
-        selectText = String.Format("SELECT {0}, DeductionTypeCode, DeductionTypeID, ChargeMethodDescription, {1} as UniqueRowID, (SUM(Total) / SUM(Quantity)) as [Rate], SUM(Quantity) as Quantity, SUM(Total) as [Total] FROM vw_GrowerDeductionsSummary", groupByField, uniqueRowIdFields)
+        ' whose quantities sum to zero gets a null Rate.
+        selectText = String.Format("SELECT {0}, DeductionTypeCode, DeductionTypeID, ChargeMethodDescription, {1} as UniqueRowID, (SUM(Total) / NULLIF(SUM(Quantity), 0)) as [Rate], SUM(Quantity) as Quantity, SUM(Total) as [Total] FROM vw_GrowerDeductionsSummary", groupByField, uniqueRowIdFields)
         ' Every non-summed column of the select must appear here. In the Deduction and
         ' ChargeMethod cases a column is listed twice, which SQL Server accepts.
         groupByText = String.Format(" GROUP BY DeductionTypeCode, DeductionTypeID, ChargeMethodDescription, {0}", groupByField)

@@ -305,27 +305,29 @@ Imports System.ComponentModel
 
 #End Region
     ''' <summary>
-    ''' Column indexes which are returned by ListAsDataTable
+    ''' Column indexes which are returned by ListAsDataTable. PlantingCode, SupplierModuleCode and
+    ''' SupplierModuleDescription are not returned and are -1. BatchCode and BatchId are returned
+    ''' only when showBatchBreakdown is True.
     ''' </summary>
     Public Enum ListAsDataTableColumnIndex
         Weight = 0
         Count = 1
         TcEs = 2
-        PlantingCode = 3
-        SupplierModuleCode = 4
-        SupplierModuleDescription = 5
-        BatchCode = 6
-        BatchId = 7
-        ReworkResultDescription = 8
-        GradeCode = 9
-        GradeDescription = 10
-        HandlingUnitCode = 11
-        HandlingUnitDescription = 12
-        ProductSizeCode = 13
-        ProductSizeDescription = 14
-        ProductDescription = 15
-        ProductCode = 16
-        FruitPerPack = 17
+        PlantingCode = -1
+        SupplierModuleCode = -1
+        SupplierModuleDescription = -1
+        BatchCode = 13
+        BatchId = 14
+        ReworkResultDescription = 3
+        GradeCode = 4
+        GradeDescription = 5
+        HandlingUnitCode = 6
+        HandlingUnitDescription = 7
+        ProductSizeCode = 8
+        ProductSizeDescription = 9
+        ProductDescription = 10
+        ProductCode = 11
+        FruitPerPack = 12
     End Enum
 
     ''' <summary>

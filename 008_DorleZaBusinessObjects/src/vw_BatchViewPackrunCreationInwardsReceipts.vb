@@ -530,7 +530,7 @@ Public Class vw_BatchViewPackrunCreationInwardsReceipts
         ''' <summary>
         ''' Lists the same 22 columns, unqualified, in the same order as ListAsDataTableColumnIndex.
         ''' </summary>
-        Public Const OpenRecordSelect As String = "SELECT  BatchId, Batch, HarvestDate, PlantingId, Planting, SupplierId, Supplier, SupplierModuleId, Supplier Module, InwardsReceipt, ReceiptedDate, NumberOfPallets, ProduceId, VarietyId, PlantedDate, EndDate, FacilityId, Facility, VarietyDescription, MinimumHarvestDate, SeasonId, SeasonCode FROM dbo.vw_BatchViewPackrunCreationInwardsReceipts"
+        Public Const OpenRecordSelect As String = "SELECT  BatchId, Batch, HarvestDate, PlantingId, Planting, SupplierId, Supplier, SupplierModuleId, [Supplier Module], InwardsReceipt, ReceiptedDate, NumberOfPallets, ProduceId, VarietyId, PlantedDate, EndDate, FacilityId, Facility, VarietyDescription, MinimumHarvestDate, SeasonId, SeasonCode FROM dbo.vw_BatchViewPackrunCreationInwardsReceipts"
 
         ''' <summary>
         ''' Returns the column names in the same order as ListAsDataTableColumnIndex, so

@@ -107,6 +107,7 @@ Public Class  vw_BcGrowerInvoices
         Dim dt As DataTable
 
         sqlWhere = Torvovia.Core.Data.CreateWhereFromArrayList(filterArgs)
+        sqlOrderBy = "ORDER BY dbo.vw_BcGrowerInvoices.InvoiceNumber ASC"
 
         Try
 
@@ -118,8 +119,6 @@ Public Class  vw_BcGrowerInvoices
                 dt = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mdbTransaction, dbCommand)
 
             End Using
-
-            sqlOrderBy = "ORDER BY dbo.vw_BcGrowerInvoices.InvoiceNumber ASC"
 
             Return dt
 

@@ -404,10 +404,10 @@ Public Class vw_BinFillingProductToPalletTypes
         Public Const PrintingStationId As String = "PrintingStationId"
         Public Const PackJobToPrintingStationAreaId As String = "PackJobToPrintingStationAreaId"
         ''' <summary>
-        ''' The column names here are written without brackets, unlike the SQL built in
+        ''' The column names here that contain spaces are bracketed, as in the SQL built in
         ''' ListAsDataTable.
         ''' </summary>
-        Public Const OpenRecordSelect As String = "SELECT  ProductId, Product Code, Product Description, Product, GradeDescription, HandlingUnitCode, BrandDescription, ProductSizeCode, PackrunId, PalletTypeId, PackJobID, PalletTypeCode, PalletTypeDescription, FillByWeight, Printing Station Area, PrintingStationId, PackJobToPrintingStationAreaId FROM dbo.vw_BinFillingProductToPalletTypes"
+        Public Const OpenRecordSelect As String = "SELECT  ProductId, [Product Code], [Product Description], Product, GradeDescription, HandlingUnitCode, BrandDescription, ProductSizeCode, PackrunId, PalletTypeId, PackJobID, PalletTypeCode, PalletTypeDescription, FillByWeight, [Printing Station Area], PrintingStationId, PackJobToPrintingStationAreaId FROM dbo.vw_BinFillingProductToPalletTypes"
         Public Shared Function ToArray() As String()
             ' The array keeps the ListAsDataTableColumnIndex order, so an element's position
             ' equals its enum value for all 17 fields.

@@ -495,7 +495,7 @@ Public Class vw_CustomLabelDespatchReceipted
 " DespatchFaciltyDescription, DespatchLabelAddressText, DespatchMarketerCode," & _
 " DespatchMarketerDescriptoin, DespatchMarketerAddress, IpNumber," & _
 " DespatchVendorNumber, DespatchID, JulianPackDate, SupplierCode, SupplierDescription," & _
-" MMCount, Product GS1 No Barcode, Product GS1 No Barcode Readable, PackerLabelAddressText, FacilityCode," & _
+" MMCount, [Product GS1 No Barcode], [Product GS1 No Barcode Readable], PackerLabelAddressText, FacilityCode," & _
 " FacilityDescription, PONumber, MarketerCode, MarketerDescription, CustomerCode," & _
 " CustomerDescription, VendorNumber, DespatchDate, EstimatedArrivalDate," & _
 " PackRunHarvestDate, ICANumber, MarketerAddress, PackHarvestDate, PalletNumber," & _

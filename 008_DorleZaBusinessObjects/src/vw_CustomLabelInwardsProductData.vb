@@ -1467,8 +1467,8 @@ Public Class vw_CustomLabelInwardsProductData
             "SupplierCode, " &
             "SupplierDescription, " &
             "MMCount, " &
-            "Product GS1 No Barcode, " &
-            "Product GS1 No Barcode Readable, " &
+            "[Product GS1 No Barcode], " &
+            "[Product GS1 No Barcode Readable], " &
             "DespatchDate, " &
             "EstimatedArrivalDate, " &
             "PackRunHarvestDate, " &

@@ -126,6 +126,14 @@ Partial Public Class vw_CustomPalletCardData
                     Dim SingleAddress As String = CStr(rw("GardeLinAddress")).Replace(vbCrLf, " ")
                     rw("AddressSingleLine") = SingleAddress
                 End If
+                If Registry.AppReg(mSysArgs).SpecifyIntendedStorageAtReceipt AndAlso rw.NzStr("StorageTypeCode") = "N/A" Then
+                    rw("StorageTypeDescription") = ""
+                    rw("StorageTypeCode") = ""
+                End If
+                If Registry.AppReg(mSysArgs).PickTypeOnPallet AndAlso rw.NzStr("PickTypeCode") = "N/A" Then
+                    rw("PickTypeDescription") = ""
+                    rw("PickTypeCode") = ""
+                End If
                 ' When GetEarliestDate returns EmptyDateValue, the row keeps the value it got from
                 ' the view.
                 If earliestBestBeforeDate <> EmptyDateValue Then rw("EarliestBestBeforeDate") = earliestBestBeforeDate

@@ -467,10 +467,10 @@ Partial Public Class vw_CustomPalletCardData
             " BlockDate," & _
             " GTINRaw," & _
             " SupplierCode," & _
-            " Planting Hpin," &
+            " [Planting Hpin]," &
             " PlantingCode," & _
             " SupplierDescription," &
-            " Supplier Hpin," &
+            " [Supplier Hpin]," &
             " MarketerCode," & _
             " MarketerDescription," & _
             " MarketerAddress," & _
@@ -500,8 +500,8 @@ Partial Public Class vw_CustomPalletCardData
             " ReportingUnitID," & _
             " TransportCompanyCode," & _
         " TransportCompanyDescription," & _
-            " Column," & _
-            " Row," & _
+            " [Column]," & _
+            " [Row]," & _
             " Room," & _
             " CareOf," & _
             " CustomLabelText," & _

@@ -125,7 +125,7 @@ Public Class vw_CustomerGroupProductMappingProduct
         ' and only appends AND to it. An empty result gets its own WHERE instead.
         Dim sWhereClause = CreateWhereFromArrayList(filterArgs)
 
-        If Not productIds Is Nothing Then
+        If Not productIds Is Nothing AndAlso productIds.Count > 0 Then
             If sWhereClause.Length > 0 Then
                 ' For productIds {3, 7} this appends " AND ProductId NOT IN (3,7)". The exclusion
                 ' applies together with every condition from filterArgs. The ids are written into

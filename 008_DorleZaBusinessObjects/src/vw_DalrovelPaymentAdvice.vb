@@ -1061,8 +1061,8 @@ Public Class vw_DalrovelPaymentAdvice
 
 		''' <summary>
 		''' Returns a new array on each call, so a caller may change it without affecting later
-		''' calls. PaymentRunId is at index 0 and Description at index 64, matching
-		''' ListAsDataTableColumnIndex.
+		''' calls. PaymentRunId is at index 0 and Description at index 64. ListAsDataTableColumnIndex
+		''' matches it up to SupplierModuleDescription at 62.
 		''' </summary>
 		Public Shared Function ToArray() As String()
 			Return New String() {PaymentRunId, PaymentPoolId, SupplierId, EntityId, PaymentInvoiceId, VarietyId, GradeId, HandlingUnitId, PaymentRunNumber, StartDate, EndDate, PaymentPoolCode, PaymentPoolDescription, PoolByVariety, PoolByGrade, PoolByHandlingUnit, PoolByProductSize, InvoiceNumber, InvoiceDate, EntityCode, EntityName, SupplierCode, SupplierDescription, VarietyCode, VarietyDescription, GradeCode, GradeDescription, HandlingUnitCode, HandlingUnitDescription, FruitPerPack, Quantity, Units, Rate, Total, ProductGroupDescription, PoolByProductGroup, InvoiceByProduct, ProductDescription, SupplierModuleId, ProductId, PaymentMethodDescription, ShowCostDetailOnInvoice, ProduceId, PaymentMethodId, ProduceCode, SupplierModuleCode, ExternalSupplier, PackrunId, PackrunCode, StartDateTime, GstRegistrationNo, ProductSizeDescription, SupplierMarketerCode, SupplierMarketerDescription, ProductSizeCode, SortOrder, Weight, PackrunPaymentTypeId, InwardsReceiptNumber, TippedQuantity, WasteWeight, ReceiptWeight, SupplierModuleDescription, SubVarietyDescription, Description}
@@ -1071,8 +1071,9 @@ Public Class vw_DalrovelPaymentAdvice
 	End Class
 
 	''' <summary>
-	''' Zero-based positions that follow FieldNames.ToArray and OpenRecordSelect. For example, Total
-	''' = 33 is ToArray()(33). When a column is added or moved, update this enum, FieldNames, both
+	''' Zero-based positions in the ListAsDataTable result. Up to 62 they follow FieldNames.ToArray
+	''' and OpenRecordSelect. For example, Total = 33 is ToArray()(33). The query selects
+	''' SubVarietyCode at 63, so the last two come one later. When a column is added or moved, update this enum, FieldNames, both
 	''' SELECT lists and GetPropertysFieldName together.
 	''' </summary>
 	Enum ListAsDataTableColumnIndex
@@ -1139,11 +1140,11 @@ Public Class vw_DalrovelPaymentAdvice
 		WasteWeight = 60
 		ReceiptWeight = 61
 		SupplierModuleDescription = 62
-		SubVarietyDescription = 63
+		SubVarietyDescription = 64
         ''' <summary>
-        ''' The last index is 64, so a full column list in this order has 65 entries.
+        ''' The last index is 65, so a full column list in this order has 66 entries.
         ''' </summary>
-        Description = 64
+        Description = 65
 	End Enum
 
 End Class

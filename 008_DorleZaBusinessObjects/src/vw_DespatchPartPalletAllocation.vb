@@ -276,8 +276,10 @@ Imports System.Reflection
             & " AND dbo.DespatchAllocatePartPallet.DeletedDate = '2099-12-31'"
 
         ' The allocation Quantity must be grouped because it is used outside COUNT. Rows split
-        ' only on PalletId and that value, not on product, supplier or day.
-        Dim sGroupBy As String = " GROUP BY dbo.vw_DespatchPartPalletAllocation.PalletId, dbo.DespatchAllocatePartPallet.Quantity"
+        ' on PalletId, product, supplier, pack day and harvest day, as in the join.
+        Dim sGroupBy As String = " GROUP BY dbo.vw_DespatchPartPalletAllocation.PalletId, dbo.vw_DespatchPartPalletAllocation.ProductId" _
+            & ", dbo.vw_DespatchPartPalletAllocation.SupplierId, dbo.vw_DespatchPartPalletAllocation.PackDay" _
+            & ", dbo.vw_DespatchPartPalletAllocation.HarvestDay, dbo.DespatchAllocatePartPallet.Quantity"
         Dim clause As String = CreateWhereFromArrayList(filterArgs)
 
         Using dbCommand As DbCommand = CreateCommand(mSysArgs, mdbTransaction, filterArgs, sSelect, clause, String.Empty, sGroupBy)

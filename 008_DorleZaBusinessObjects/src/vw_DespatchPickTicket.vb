@@ -765,7 +765,7 @@ Public Class vw_DespatchPickTicket
 
 		''' <summary>
 		''' Returns the 45 column names in select order. Index i here matches member i of
-		''' ListAsDataTableColumnIndex.
+		''' ListAsDataTableColumnIndex up to PalletNumber; later members are one higher.
 		''' </summary>
 		Public Shared Function ToArray() As String()
 			Return New String() {ShipStreetNum, ShipRoad, ShipSuburb, ShipTown, ShipCountry, ShipPostalCode, OrderNumber, ShipDate, PoNumber, TraderCode, TraderDescription, DeliveryDate, CarrierCode, CarrierDescription, ShipperCode, ShipperDescription, WhrseCode, WhrseDescription, Phone, TransportTemp, ProductDescription, BrandCode, ProductOf, CarrierConfirmationComments, WhrseStreetNum, WhrseRoad, WhrseSuburb, WhrseCity, WhrseCountry, WhrsePostalCode, CustomerCode, CustomerDescription, DespatchRef, DespatchId, PricePerUnit, DeliveryDocketNumber, vw_DespatchPickTicket.FieldNames.PaymentTerms, OrderDate, PickTicketComments, PaymentMethodDescription, FullPalletQuantity, PalletNumber, OrderQuantity, FreightChargeCode, LotNumber}
@@ -774,9 +774,10 @@ Public Class vw_DespatchPickTicket
 
 
 	''' <summary>
-	''' The positions run from ShipStreetNum = 0 to LotNumber = 44 and follow the order of
-	''' OpenRecordSelect and FieldNames.ToArray. That list leaves out AlternatePalletNumber, which
-	''' the ListAsDataTable select puts between PalletNumber and OrderQuantity. Keep this enum in
+	''' The positions run from ShipStreetNum = 0 to LotNumber = 45 and follow the order of the
+	''' ListAsDataTable select. Position 42 is AlternatePalletNumber, which has no member here and
+	''' sits between PalletNumber and OrderQuantity. OpenRecordSelect and FieldNames.ToArray leave
+	''' it out, so their positions after PalletNumber are one lower. Keep this enum in
 	''' step with the select it is used against when columns are added or reordered.
 	''' </summary>
 	Public Enum ListAsDataTableColumnIndex As Integer
@@ -822,7 +823,7 @@ Public Class vw_DespatchPickTicket
 		PaymentMethodDescription
 		FullPalletQuantity
 		PalletNumber
-		OrderQuantity
+		OrderQuantity = 43
 		FreightChargeCode
 		LotNumber
 	End Enum

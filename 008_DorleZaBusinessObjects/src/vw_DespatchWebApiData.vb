@@ -136,8 +136,8 @@ Public Class vw_DespatchWebApiData
             Case "HarvestDate"
                 Return "HarvestDate"
             Case "CustomOrderNumber"
-                ' CustomOrderNumber resolves to a column name here even though ListAsDataTable
-                ' returns it only through the BookingRefNo alias.
+                ' CustomOrderNumber is a column that ListAsDataTable also selects under its
+                ' own name.
                 Return "CustomOrderNumber"
             Case "ProductId"
                 Return "ProductId"
@@ -243,12 +243,9 @@ Public Class vw_DespatchWebApiData
         Dim OrderBy As String = ""
         Dim GroupBy As String = ""
 
-        ' The leading comma is required because this text is appended straight after
-        ' AlternatePalletNumber with no separator. For example, with the setting on, the tail
-        ' becomes "AlternatePalletNumber, dbo.vw_DespatchWebApiData.CustomOrderNumber AS
-        ' BookingRefNo FROM dbo.vw_DespatchWebApiData". The space added after it is what keeps
-        ' FROM from running into the column name.
-        Dim bookingRefNo = ", dbo.vw_DespatchWebApiData.BookingRefNo"
+        ' This text takes the BookingRefNo place in the SELECT list, between VentSetting and
+        ' ExportPermitNumber, so column positions do not depend on the setting.
+        Dim bookingRefNo = "dbo.vw_DespatchWebApiData.BookingRefNo"
         ' This registry setting is read on every call, so a change takes effect on the next
         ' call without rebuilding this object. It changes only which column is returned under
         ' the name BookingRefNo. The WHERE clause built from filterArgs still sees the view's
@@ -258,13 +255,12 @@ Public Class vw_DespatchWebApiData
             ' matches the view's BookingRefNo column even when this alias makes the returned
             ' BookingRefNo hold the custom order number. To select rows by the value a caller
             ' actually sees here, filter on CustomOrderNumber instead.
-            bookingRefNo = ", dbo.vw_DespatchWebApiData.CustomOrderNumber AS BookingRefNo"
+            bookingRefNo = "dbo.vw_DespatchWebApiData.CustomOrderNumber AS BookingRefNo"
         End If
 
-        ' With the SendCustomOrderNumberAsBookingRef setting on, this selects the view's
-        ' BookingRefNo and then CustomOrderNumber aliased as BookingRefNo. CustomOrderNumber
-        ' is not otherwise in this list, so the alias is the only way its value reaches the
-        ' result. Column positions here are built separately from FieldNames.ToArray and
+        ' With the SendCustomOrderNumberAsBookingRef setting on, the BookingRefNo column holds
+        ' CustomOrderNumber aliased as BookingRefNo. CustomOrderNumber is also selected under
+        ' its own name. Column positions here are built separately from FieldNames.ToArray and
         ' ListAsDataTableColumnIndex, so check them by hand after any edit.
         Dim SqlQuery As String = "SELECT  dbo.vw_DespatchWebApiData.DespatchID, " & _
                                                     "dbo.vw_DespatchWebApiData.OrderID, " & _
@@ -314,6 +310,7 @@ Public Class vw_DespatchWebApiData
                                                     "dbo.vw_DespatchWebApiData.GardeLinConnectionId, " & _
                                                     "dbo.vw_DespatchWebApiData.PackerCode, " & _
                                                     "dbo.vw_DespatchWebApiData.HarvestDate, " & _
+                                                    "dbo.vw_DespatchWebApiData.CustomOrderNumber, " & _
                                                     "dbo.vw_DespatchWebApiData.ProductId, " & _
                                                     "dbo.vw_DespatchWebApiData.PlantingId, " & _
                                                     "dbo.vw_DespatchWebApiData.PalletId, " & _
@@ -328,14 +325,14 @@ Public Class vw_DespatchWebApiData
                                                     "dbo.vw_DespatchWebApiData.ContainerReleaseNo, " & _
                                                     "dbo.vw_DespatchWebApiData.TemperatureSetting, " & _
                                                     "dbo.vw_DespatchWebApiData.VentSetting, " & _
-                                                    "dbo.vw_DespatchWebApiData.BookingRefNo, " & _
+                                                    bookingRefNo & ", " & _
                                                     "dbo.vw_DespatchWebApiData.ExportPermitNumber, " & _
                                                     "dbo.vw_DespatchWebApiData.HumiditySetting, " & _
                                                     "dbo.vw_DespatchWebApiData.TempRecorderSeperated, " & _
                                                     "dbo.vw_DespatchWebApiData.GardeLinRequestLineId, " & _
                                                     "dbo.vw_DespatchWebApiData.PackingAttributeCode, " & _
                                                     "dbo.vw_DespatchWebApiData.PackrunTypeID, " & _
-                                                    "dbo.vw_DespatchWebApiData.AlternatePalletNumber" & bookingRefNo & " " & _
+                                                    "dbo.vw_DespatchWebApiData.AlternatePalletNumber " & _
                                             "FROM dbo.vw_DespatchWebApiData"
 
         ' The clause is built from the same filterArgs that CreateCommand also receives. Every
@@ -1224,9 +1221,9 @@ Public Class vw_DespatchWebApiData
                 Return Me.GetFilterValue(Of String)(TABLE_NAME, "CustomOrderNumber", "")
             End Get
             Set(ByVal value As String)
-                ' CustomOrderNumber stays filterable even though ListAsDataTable does not
-                ' select it under its own name. With SendCustomOrderNumberAsBookingRef on, its
-                ' value comes back in the BookingRefNo column. This is the filter that matches
+                ' ListAsDataTable selects CustomOrderNumber under its own name. With
+                ' SendCustomOrderNumberAsBookingRef on, its value also comes back in the
+                ' BookingRefNo column. This is the filter that matches
                 ' that returned value.
                 SetFilter(TABLE_NAME, "CustomOrderNumber", DBType.AnsiString, value, arithOperator)
             End Set
@@ -1662,7 +1659,7 @@ Public Class vw_DespatchWebApiData
             End Get
             Set(ByVal value As String)
                 ' This matches AlternatePalletNumber as text. It is the last column in the
-                ' SELECT before any booking-ref column is appended.
+                ' SELECT.
                 SetFilter(TABLE_NAME, "AlternatePalletNumber", DBType.AnsiString, value, arithOperator)
             End Set
         End Property

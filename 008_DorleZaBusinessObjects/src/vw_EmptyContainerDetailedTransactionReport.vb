@@ -420,7 +420,7 @@
         Public Const EmptyContainerAccountCode As String = "EmptyContainerAccountCode"
         Public Const EmptyContainerAccountDescription As String = "EmptyContainerAccountDescription"
 
-        Public Const OpenRecordSelect As String = "SELECT  TransactionDate, SupplierId, SupplierCode, SupplierDescription, EmptyContainerTypeId, EmptyContainerCode, EmptyContainerDescription, Issued, Returned Empty, Product In, Adjustments, Container Despatched, Container Undespatched, Container Credit, Container Credit Removed, Receipt Number, EmptyContainerTransactionTypeId, Empty Container Transaction Number, Reference, EmptyContainerAccountId, EmptyContainerAccountCode, EmptyContainerAccountDescription FROM dbo.vw_EmptyContainerDetailedTransactionReport"
+        Public Const OpenRecordSelect As String = "SELECT  TransactionDate, SupplierId, SupplierCode, SupplierDescription, EmptyContainerTypeId, EmptyContainerCode, EmptyContainerDescription, Issued, [Returned Empty], [Product In], Adjustments, [Container Despatched], [Container Undespatched], [Container Credit], [Container Credit Removed], [Receipt Number], EmptyContainerTransactionTypeId, [Empty Container Transaction Number], Reference, EmptyContainerAccountId, EmptyContainerAccountCode, EmptyContainerAccountDescription FROM dbo.vw_EmptyContainerDetailedTransactionReport"
         Public Shared Function ToArray() As String()
             ' Builds a new array on every call, so a caller may change the result without
             ' affecting other callers. The order matches ListAsDataTableColumnIndex.

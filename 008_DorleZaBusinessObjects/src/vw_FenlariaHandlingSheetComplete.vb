@@ -458,11 +458,11 @@ Public Class vw_FenlariaHandlingSheetComplete
                     Dim totalTippedQty As Double = 0
                     ' A pallet can appear on several rows, for example once per despatch, so only
                     ' its first row's tips are counted. Counting every row would inflate the total
-                    ' and shrink every share. A null tips value on that first row makes the
-                    ' conversion throw.
+                    ' and shrink every share. A null tips value on that first row counts as
+                    ' zero.
                     For Each palletGroup In rowGroupRecord.GroupBy(Function(gr) gr("PalletNumber"))
                         'We only add the pallet once
-                        totalTippedQty += CType(palletGroup.First()("TippedQuantity"), Double)
+                        totalTippedQty += Convert.ToDouble(palletGroup.First().NzDec("TippedQuantity"))
                     Next
 
                     'Split Pack full fruit Despatch

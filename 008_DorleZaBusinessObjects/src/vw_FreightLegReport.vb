@@ -134,7 +134,10 @@ Public Function ListAsDataTable(ByVal filterArgs As IFilterArguments) As DataTab
 			"dbo.vw_FreightLegReport.TransportCompanyCode, " & _
 			"dbo.vw_FreightLegReport.TransportCompanyDescription, " & _
 			"dbo.vw_FreightLegReport.Rate, " & _
-			"dbo.vw_FreightLegReport.FuelLevy " &
+			"dbo.vw_FreightLegReport.FuelLevy, " & _
+			"dbo.vw_FreightLegReport.ChargeMethodID, " & _
+			"dbo.vw_FreightLegReport.ChargeMethodCode, " & _
+			"dbo.vw_FreightLegReport.ChargeMethodDescription " & _
 			"FROM dbo.vw_FreightLegReport"
 
 	' filterArgs feeds both this WHERE text and CreateCommand below. Both must get the

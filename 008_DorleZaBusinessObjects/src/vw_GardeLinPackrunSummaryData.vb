@@ -530,7 +530,8 @@ Imports Torvovia.Interfaces
         ''' trimmed and kept only if it parses as Integer. It is then written back from the parsed
         ''' number, so no other text from the value reaches the SQL. For example, " 12, abc,7,12"
         ''' gives "12,7,12". Duplicates stay, and a number too large for Integer, such as
-        ''' "3000000000", is dropped. Nothing, or a value with no valid ids, gives an empty string.
+        ''' "3000000000", is dropped. Nothing, or a value with no valid ids, gives "NULL", so the
+        ''' IN clause stays valid SQL and matches no rows.
         ''' </summary>
         Private Shared Function ToIdList(ByVal value As String) As String
             Dim ids As New List(Of String)
@@ -538,6 +539,7 @@ Imports Torvovia.Interfaces
                 Dim id As Integer
                 If Integer.TryParse(item.Trim(), id) Then ids.Add(id.ToString())
             Next
+            If ids.Count = 0 Then Return "NULL"
             Return String.Join(",", ids)
         End Function
 

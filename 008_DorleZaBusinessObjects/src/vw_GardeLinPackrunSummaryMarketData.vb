@@ -85,7 +85,7 @@ Public Class vw_GardeLinPackrunSummaryMarketData
 
         Public WriteOnly Property ProductionRunCodes(Optional arithOperator As String = "=") As List(Of String)
             Set(value As List(Of String))
-                SetFilter("vw_GardeLinPackrunSummaryData", "ProductionRunCode", DbType.String, value, arithOperator)
+                SetFilter(TABLE_NAME, "PackrunCode", DbType.String, value, arithOperator, "ProductionRunCodes", "ProductionRunCodes")
             End Set
         End Property
 

@@ -152,7 +152,7 @@ End Function
 	Public Function ListAsDataTable(filterArgs As Torvovia.Interfaces.IFilterArguments, Optional ignoreZeroPriceValidation As Boolean = False) As DataTable
 
 		Dim KeyFieldSelectBlock As String = String.Empty 
-		Dim KeyFieldOrderBlock As String = String.Empty 
+		Dim KeyFieldOrderBlock As String = "ORDER BY dbo.vw_InvoiceLinesExport.InvoiceDate"
 		Dim SelectStr As String
 		Dim Results As DataTable
 		' Column order here sets the DataTable column order that ListAsDataTableColumnIndex
@@ -321,8 +321,6 @@ End Function
 
 				Next
 			End If
-			KeyFieldSelectBlock = "ORDER BY dbo.vw_InvoiceLinesExport.InvoiceDate"
-
 			Return Results
 
 		Catch ex As Exception

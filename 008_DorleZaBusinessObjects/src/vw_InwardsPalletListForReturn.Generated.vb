@@ -124,7 +124,7 @@ Public Class vw_InwardsPalletListForReturn
 
         Public Const Status As String = "Status"
 
-        Public Const OpenRecordSelect As String = "SELECT  InwardsReceiptId, PalletId, PalletNumber, PackId, PackNumber, ProductId, Product, Count, VarietyId, Variety, GradeId, Grade, ProduceId, Produce, ProductSizeId, Product Size, PalletTypeID, Pallet Type, FacilityId, Facility, HandlingUnitId, Handling Unit, PalletStatusID, Status FROM dbo.vw_InwardsPalletListForReturn"
+        Public Const OpenRecordSelect As String = "SELECT  InwardsReceiptId, PalletId, PalletNumber, PackId, PackNumber, ProductId, Product, Count, VarietyId, Variety, GradeId, Grade, ProduceId, Produce, ProductSizeId, [Product Size], PalletTypeID, [Pallet Type], FacilityId, Facility, HandlingUnitId, [Handling Unit], PalletStatusID, Status FROM dbo.vw_InwardsPalletListForReturn"
 
         ''' <summary>
         ''' The order must match ListAsDataTableColumnIndex and the select list in ListAsDataTable.

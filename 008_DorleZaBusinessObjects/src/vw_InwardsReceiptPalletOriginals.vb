@@ -658,7 +658,7 @@ Public Class vw_InwardsReceiptPalletOriginals
         Public Const GradeCode As String = "GradeCode"
         Public Const ProduceColour As String = "ProduceColour"
         Public Const OriginalPacks As String = "OriginalPacks"
-        Public Const OpenRecordSelect As String = "SELECT  InwardsReceiptId, Number, Receipted Date, SupplierId, Supplier, SupplierCode, PalletId, PalletNumber, PalletStatusId, PalletTypeCode, ProductDescription, FacilityId, Destination Facility, Truck, Driver, ExternalLoadNumber, VarietyDescription, UnitWeight, SourceFacilityId, SourceFacilityDescription, TransportCompanyId, Transport Company, Pick Gang, ProductId, ProductCode, BrandCode, BrandDescription, VarietyCode, ProductSizeCode, HandlingUnitCode, GradeCode, ProduceColour, OriginalPacks FROM dbo.vw_InwardsReceiptPalletOriginals"
+        Public Const OpenRecordSelect As String = "SELECT  InwardsReceiptId, Number, [Receipted Date], SupplierId, Supplier, SupplierCode, PalletId, PalletNumber, PalletStatusId, PalletTypeCode, ProductDescription, FacilityId, [Destination Facility], Truck, Driver, ExternalLoadNumber, VarietyDescription, UnitWeight, SourceFacilityId, SourceFacilityDescription, TransportCompanyId, [Transport Company], [Pick Gang], ProductId, ProductCode, BrandCode, BrandDescription, VarietyCode, ProductSizeCode, HandlingUnitCode, GradeCode, ProduceColour, OriginalPacks FROM dbo.vw_InwardsReceiptPalletOriginals"
 
         ''' <summary>
         ''' Returns the 33 column names in the same order as the SELECT and

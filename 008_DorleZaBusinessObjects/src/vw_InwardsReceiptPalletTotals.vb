@@ -127,7 +127,7 @@ Public Class vw_InwardsReceiptPalletTotals
 		Public Const TotalBins As String = "Total Bins"
 		Public Const ReceiptedPalletsOrignal As String = "Receipted Pallets Orignal"
 		Public Const ReceiptedPalletsCurrent As String = "Receipted Pallets Current"
-		Public Const OpenRecordSelect As String = "SELECT " & " InwardsReceiptId, Total Bins, Receipted Pallets Orignal, Receipted Pallets Current FROM dbo.vw_InwardsReceiptPalletTotals"
+		Public Const OpenRecordSelect As String = "SELECT " & " InwardsReceiptId, [Total Bins], [Receipted Pallets Orignal], [Receipted Pallets Current] FROM dbo.vw_InwardsReceiptPalletTotals"
 
 		Public Shared Function ToArray() As String()
 			' The order here matches ListAsDataTableColumnIndex.
@@ -156,7 +156,7 @@ Public Class vw_InwardsReceiptPalletTotals
 		Dim where As String
 
 		Const selectList As String = "SELECT " &
-			" dbo.vw_InwardsReceiptPalletTotals.InwardsReceiptId, dbo.vw_InwardsReceiptPalletTotals.[Total Bins], dbo.vw_InwardsReceiptPalletTotals.[Receipted Pallets Orignal]" &
+			" dbo.vw_InwardsReceiptPalletTotals.InwardsReceiptId, dbo.vw_InwardsReceiptPalletTotals.[Total Bins], dbo.vw_InwardsReceiptPalletTotals.[Receipted Pallets Orignal], dbo.vw_InwardsReceiptPalletTotals.[Receipted Pallets Current]" &
 			" FROM dbo.vw_InwardsReceiptPalletTotals"
 
 		' The WHERE text comes only from filterArgs, so with no filters set there is one row

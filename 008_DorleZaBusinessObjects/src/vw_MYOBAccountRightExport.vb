@@ -563,7 +563,7 @@ Public Class vw_MYOBAccountRightExport
 		Public Const RawUnitPrice As String = "RawUnitPrice"
 		Public Const UnitPrice As String = "UnitPrice"
 		Public Const AccountPaid As String = "AccountPaid"
-		Public Const OpenRecordSelect As String = "SELECT  Id, Account Name, Account Number, Name on Card, RawTaxAmount, TaxAmount, Invoice No, Terms Payment is due, Customer PO, Tax Code, Account No, RawAmount, Amount, Description, Inclusive, RawJournalMemo, JournalMemo, Job Number, SortOrder, Date, SourceFacilityId, RawQuantity, Quantity, ProductCode, RawUnitPrice, UnitPrice, AccountPaid FROM dbo.vw_MYOBAccountRightExport"
+		Public Const OpenRecordSelect As String = "SELECT  Id, [Account Name], [Account Number], [Name on Card], RawTaxAmount, TaxAmount, [Invoice No], [Terms Payment is due], [Customer PO], [Tax Code], [Account No], RawAmount, Amount, Description, Inclusive, RawJournalMemo, JournalMemo, [Job Number], SortOrder, Date, SourceFacilityId, RawQuantity, Quantity, ProductCode, RawUnitPrice, UnitPrice, AccountPaid FROM dbo.vw_MYOBAccountRightExport"
 
 		''' <summary>
 		''' Entries are in the same order as the SELECT list and ListAsDataTableColumnIndex,

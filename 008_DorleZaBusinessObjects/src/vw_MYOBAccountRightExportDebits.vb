@@ -517,7 +517,7 @@ Public Class vw_MYOBAccountRightExportDebits
         Public Const UnitPrice As String = "UnitPrice"
 
         Public Const OpenRecordSelect As String = _
-"SELECT  Id, Account Name, Account Number, Name on Card, RawTaxAmount, TaxAmount, Invoice No, Terms Payment is due, Customer PO, Tax Code, Account No, RawAmount, Amount, Description, Inclusive, RawJournalMemo, JournalMemo, Job Number, SortOrder, Date, SourceFacilityId, RawQuantity, Quantity, ProductCode, RawUnitPrice, UnitPrice FROM dbo.vw_MYOBAccountRightExportDebits"
+"SELECT  Id, [Account Name], [Account Number], [Name on Card], RawTaxAmount, TaxAmount, [Invoice No], [Terms Payment is due], [Customer PO], [Tax Code], [Account No], RawAmount, Amount, Description, Inclusive, RawJournalMemo, JournalMemo, [Job Number], SortOrder, Date, SourceFacilityId, RawQuantity, Quantity, ProductCode, RawUnitPrice, UnitPrice FROM dbo.vw_MYOBAccountRightExportDebits"
 
         ''' <summary>
         ''' Same order as the SELECT in ListAsDataTable and as ListAsDataTableColumnIndex, so

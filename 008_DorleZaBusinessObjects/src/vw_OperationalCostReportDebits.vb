@@ -322,10 +322,10 @@ Public Class vw_OperationalCostReportDebits
 				vw_OperationalCostReportDebits
 			
 			"
-		' Every selected column is listed here and nothing is aggregated, so the grouping drops
-		' duplicates the way SELECT DISTINCT would. Two debit lines that agree on all 41 output
-		' columns come back as one row, even if their DebitNoteOperationalCostId values differ. An
-		' example is the same number, rate, quantity and total. A column added to the SELECT must
+		' Every selected column is listed here and nothing is aggregated. DebitNoteOperationalCostId
+		' is grouped on too, so two debit lines that agree on all 41 output columns still come back
+		' as separate rows when their DebitNoteOperationalCostId values differ. An example is the
+		' same number, rate, quantity and total. A column added to the SELECT must
 		' be added here too, under its view name rather than its alias, or the server rejects the
 		' query.
 		strGroupBy = "
@@ -370,7 +370,8 @@ Public Class vw_OperationalCostReportDebits
 				vw_OperationalCostReportDebits.AlternateAccountingTaxType,
 				vw_OperationalCostReportDebits.GstApplicable,
 				vw_OperationalCostReportDebits.InternalDebit,
-				vw_OperationalCostReportDebits.CreditToCustomer
+				vw_OperationalCostReportDebits.CreditToCustomer,
+				vw_OperationalCostReportDebits.DebitNoteOperationalCostId
 		"
 		' The WHERE text is built from filterArgs before the command exists. The same filterArgs
 		' is then passed to CreateCommand, so both must come from one instance, filled before this

@@ -623,9 +623,8 @@ Public Class vw_OrderAllocation
         Dim postOrderByWhere As String = String.Empty
         Dim result As DataTable
 
-        ' This select stops at Colour, so tables from this overload hold 27 columns and no
-        ' LoadPriority or ProduceId. ListAsDataTableColumnIndex positions 0 to 26 still line up,
-        ' but LoadPriority (27) and ProduceId (28) fall outside these tables.
+        ' This select holds the same 29 columns in the same order as the other overload, so
+        ' ListAsDataTableColumnIndex positions 0 to 28 line up with these tables.
         Dim Sql = "SELECT  dbo.vw_OrderAllocation.DespatchID" &
                 ", dbo.vw_OrderAllocation.DespatchRef" &
                 ", dbo.vw_OrderAllocation.DespatchDate" &
@@ -653,6 +652,8 @@ Public Class vw_OrderAllocation
                 ", dbo.vw_OrderAllocation.LoadingComplete" &
                 ", dbo.vw_OrderAllocation.RequiredDate" &
                 ", dbo.vw_OrderAllocation.Colour" &
+                ", dbo.vw_OrderAllocation.LoadPriority" &
+                ", dbo.vw_OrderAllocation.ProduceId" &
                 " FROM dbo.vw_OrderAllocation"
         whereClause = CreateWhereFromArrayList(filterArgs)
         ' The orderBy text is spliced into the SQL rather than bound as a parameter, so it is
@@ -664,8 +665,10 @@ Public Class vw_OrderAllocation
             Throw New ArgumentException("The order by clause contains invalid characters.", NameOf(orderBy))
         End If
         ' Unlike the fixed " ORDER BY OrderNumber ASC", the sort here is whatever passed the check
-        ' above.
-        browseOrderBy = $" ORDER BY {orderBy}"
+        ' above, and there is no ORDER BY when orderBy is blank.
+        If Not String.IsNullOrWhiteSpace(orderBy) Then
+            browseOrderBy = $" ORDER BY {orderBy}"
+        End If
 
         Try
             Using cmd = CreateCommand(mSysArgs, mdbTransaction, filterArgs, Sql, whereClause, browseOrderBy, postOrderByWhere)

@@ -814,15 +814,15 @@ Public Class vw_OrderDespatchReport
         Public Const DestinationPlantingId As String = "DestinationPlantingId"
         Public Const OrderSupplierModule As String = "Order Supplier Module"
         Public Const DespatchPlanting As String = "Despatch Planting"
-        Public Const OpenRecordSelect As String = "SELECT  Order Number, Despatch Ref, PO Number, DestinationFacility, OrderDate, Customer," & _
-                                                  " Source Facility, Order Type, Order Status, Promotion, DespatchDate, ETA, Transport Company, ProduceCode," & _
+        Public Const OpenRecordSelect As String = "SELECT  [Order Number], [Despatch Ref], [PO Number], DestinationFacility, OrderDate, Customer," & _
+                                                  " [Source Facility], [Order Type], [Order Status], Promotion, DespatchDate, ETA, [Transport Company], ProduceCode," & _
                                                   " ProduceDescription, VarietyCode, VarietyDescription, GradeCode, GradeDescription, ProductSizeCode," & _
                                                   " ProductSizeDescription, PackTypeCode, PackTypeDescription, HandlingUnitCode, HandlingUnitDescription," & _
-                                                  " SourceFacilityDescription, Despatched Pallets, Priced, Finalised, Sent To Accounts, Loading Complete," & _
-                                                  " Account Paid, Chargeable Freight, Invoiced, Order Value, DespatchID, OrderID, Product, Product Description," & _
-                                                  " Care Of, PO Box, Street Road, Street Number, Suburb, City/Town, Postal Code, Country, Pallet Spaces, CustomerID," & _
-                                                  " Unit Type, Ordered Units, Dispatched Units, UnitPrice, SupplierModuleId, DestinationPlantingId," & _
-                                                  " Order Supplier Module, Despatch Planting" & _
+                                                  " SourceFacilityDescription, [Despatched Pallets], Priced, Finalised, [Sent To Accounts], [Loading Complete]," & _
+                                                  " [Account Paid], [Chargeable Freight], Invoiced, [Order Value], DespatchID, OrderID, Product, [Product Description]," & _
+                                                  " [Care Of], [PO Box], [Street Road], [Street Number], Suburb, [City/Town], [Postal Code], Country, [Pallet Spaces], CustomerID," & _
+                                                  " [Unit Type], [Ordered Units], [Dispatched Units], UnitPrice, SupplierModuleId, DestinationPlantingId," & _
+                                                  " [Order Supplier Module], [Despatch Planting]" & _
                                                   " FROM dbo.vw_OrderDespatchReport"
 
         ''' <summary>
@@ -838,7 +838,7 @@ Public Class vw_OrderDespatchReport
                                          FieldNames.SourceFacilityDescription, FieldNames.DespatchedPallets, FieldNames.Priced, FieldNames.Finalised, FieldNames.SentToAccounts, _
                                          FieldNames.LoadingComplete, FieldNames.AccountPaid, FieldNames.ChargeableFreight, FieldNames.Invoiced, FieldNames.OrderValue, FieldNames.DespatchId, _
                                          FieldNames.OrderId, FieldNames.Product, FieldNames.ProductDescription, FieldNames.CareOf, FieldNames.PoBox, FieldNames.StreetRoad, FieldNames.StreetNumber, _
-                                         FieldNames.Suburb, FieldNames.PostalCode, FieldNames.Country, FieldNames.PalletSpaces, FieldNames.CustomerId, FieldNames.UnitType, FieldNames.OrderedUnits, _
+                                         FieldNames.Suburb, FieldNames.CityTown, FieldNames.PostalCode, FieldNames.Country, FieldNames.PalletSpaces, FieldNames.CustomerId, FieldNames.UnitType, FieldNames.OrderedUnits, _
                                          FieldNames.DispatchedUnits, FieldNames.UnitPrice, FieldNames.SupplierModuleId, FieldNames.DestinationPlantingId, FieldNames.OrderSupplierModule, FieldNames.DespatchPlanting}
         End Function
     End Class
@@ -892,17 +892,18 @@ Public Class vw_OrderDespatchReport
         StreetRoad = 41
         StreetNumber = 42
         Suburb = 43
-        PostalCode = 44
-        Country = 45
-        PalletSpaces = 46
-        CustomerId = 47
-        UnitType = 48
-        OrderedUnits = 49
-        DispatchedUnits = 50
-        UnitPrice = 51
-        SupplierModuleId = 52
-        DestinationPlantingId = 53
-        OrderSupplierModule = 54
-        DespatchPlanting = 55
+        CityTown = 44
+        PostalCode = 45
+        Country = 46
+        PalletSpaces = 47
+        CustomerId = 48
+        UnitType = 49
+        OrderedUnits = 50
+        DispatchedUnits = 51
+        UnitPrice = 52
+        SupplierModuleId = 53
+        DestinationPlantingId = 54
+        OrderSupplierModule = 55
+        DespatchPlanting = 56
     End Enum
 End Class

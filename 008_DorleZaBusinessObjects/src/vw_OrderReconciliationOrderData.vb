@@ -217,13 +217,13 @@ Public Class vw_OrderReconciliationOrderData
                         For Each row As DataRow In oGroup
                             ' Worked example: despatches A and B each hold one row with
                             ' OrderedQuantity 120 and OrderedKgs 600. The first group sums to
-                            ' 120 and 600, and there are 2 despatch groups. Both rows become
+                            ' 120 and 600, and the order group holds 2 rows. Both rows become
                             ' 60 and 300, so a total over the order comes back to 120 and 600
                             ' instead of 240 and 1200. Decimal division is not exact for every
                             ' count: 100 over 3 gives a repeating 33.33… on each row, so the
                             ' three shares add up to slightly less than 100.
-                            row.Item("OrderedQuantity") = Decimal.Divide(product, despatchGroups.Count)
-                            row.Item("OrderedKgs") = Decimal.Divide(totKgs, despatchGroups.Count)
+                            row.Item("OrderedQuantity") = Decimal.Divide(product, oGroup.Count())
+                            row.Item("OrderedKgs") = Decimal.Divide(totKgs, oGroup.Count())
                         Next
                     End If
                 Next

@@ -746,7 +746,7 @@ Public Partial Class vw_PackJobSummary
         Public Const Expr1 As String = "Expr1"
 
         'Declare the open
-        Public Const OpenRecordSelect As String = "SELECT  PackedOnDate, BestBeforeDate, TargetCrates, ProductCode, ProductDescription, Weight, LabelTypeDescription, PackTypeCode, HandlingUnitCode, ProductSizeCode, PackrunId, PackJobID, DeletedDate, ProduceImage, Packed Crates, Drops, SortOrder, LabelTypeID, NoPackingAllowed, Count, DisplayUntilDate, GraderDescription, GradeDescription, BrandDescription, PalletNumber, PalletPacks, PalletiseModeDescription, Paused, ContinuousPacking, RequiredPallets, HarvestDate, PackjobColour, CustomerGroupDescription, PalletCardFormatCode, MarketId, MarketCode, MarketDescription, ProductId, DistancePerBin, Expr1 FROM dbo.vw_PackJobSummary"
+        Public Const OpenRecordSelect As String = "SELECT  PackedOnDate, BestBeforeDate, TargetCrates, ProductCode, ProductDescription, Weight, LabelTypeDescription, PackTypeCode, HandlingUnitCode, ProductSizeCode, PackrunId, PackJobID, DeletedDate, ProduceImage, [Packed Crates], Drops, SortOrder, LabelTypeID, NoPackingAllowed, Count, DisplayUntilDate, GraderDescription, GradeDescription, BrandDescription, PalletNumber, PalletPacks, PalletiseModeDescription, Paused, ContinuousPacking, RequiredPallets, HarvestDate, PackjobColour, CustomerGroupDescription, PalletCardFormatCode, MarketId, MarketCode, MarketDescription, ProductId, DistancePerBin, Expr1 FROM dbo.vw_PackJobSummary"
 
         ''' <summary>
         ''' Same order as the SELECT list and ListAsDataTableColumnIndex, so ToArray()(i) names

@@ -263,7 +263,7 @@ Public Class vw_PackMovements
         ''' </summary>
         Public Const AppUser As String = "App User"
         Public Const CurrentPallet As String = "CurrentPallet"
-        Public Const OpenRecordSelect As String = "SELECT  PalletID, Date, Pack, Transaction, PC, Version, App User, CurrentPallet FROM dbo.vw_PackMovements"
+        Public Const OpenRecordSelect As String = "SELECT  PalletID, Date, Pack, [Transaction], PC, Version, [App User], CurrentPallet FROM dbo.vw_PackMovements"
 
         Public Sub New()
         End Sub

@@ -375,21 +375,21 @@ Public Class vw_PackagingMaterialTransactions
 		Public Const OpenRecordSelect As String = "SELECT " &
 				" " & PackagingMaterialId & "," &
 				" " & PackagingMaterialInventoryId & "," &
-				" " & TransactionDate & "," &
-				" " & AppUser & "," &
+				" [" & TransactionDate & "]," &
+				" [" & AppUser & "]," &
 				" " & Facility & "," &
-				" " & AdjustedAvailableStock & "," &
-				" " & CurrentAvailableStock & "," &
-				" " & AdjustedInUse & "," &
-				" " & CurrentInUse & "," &
-				" " & OrderType & "," &
+				" [" & AdjustedAvailableStock & "]," &
+				" [" & CurrentAvailableStock & "]," &
+				" [" & AdjustedInUse & "]," &
+				" [" & CurrentInUse & "]," &
+				" [" & OrderType & "]," &
 				" " & Reference & "," &
 				" " & CostPrice & "," &
 				" " & InvoiceChargeRate & "," &
 				" " & AdjustmentReasonCode & "," &
-				" " & BatchNumber & "," &
-				" " & PackagingLocation & "," &
-				" " & ReturnLocation &
+				" [" & BatchNumber & "]," &
+				" [" & PackagingLocation & "]," &
+				" [" & ReturnLocation & "]" &
 				" FROM dbo." & TABLE_NAME
 		''' <summary>
 		''' Same column order as ListAsDataTableColumnIndex and the SELECT list in ListAsDataTable.

@@ -21,12 +21,12 @@ Partial Public Class vw_PackagingPurchaseOrderMaterialTransactions
         Public Const OpenRecordSelect As String = "SELECT  PackagingPurchaseOrderId, " & _
          "PackagingMaterialId, " & _
          "PackagingMaterialInventoryId, " & _
-         "Transaction Date, " & _
+         "[Transaction Date], " & _
          "PackagingMaterialDescription, " & _
-         "Packaging Receipt Number, " & _
-         "App User, " & _
+         "[Packaging Receipt Number], " & _
+         "[App User], " & _
          "Facility, " & _
-         "Adjusted Available Stock, " & _
+         "[Adjusted Available Stock], " & _
          "Rate, " & _
          "Total " & _
 "FROM dbo.vw_PackagingPurchaseOrderMaterialTransactions"

@@ -110,7 +110,7 @@ Public Class vw_PackrunProposedInventory
          End Using
          Return result
       Catch ex As Exception
-         Throw New Exception(ex.Message)
+         Throw
       End Try
    End Function
 

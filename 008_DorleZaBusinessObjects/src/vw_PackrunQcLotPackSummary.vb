@@ -102,7 +102,7 @@ Public Class vw_PackrunQcLotPackSummary
       ''' <remarks></remarks>
       <System.Runtime.CompilerServices.IndexerName("PackrunId")> _
       <RadPropertyKey(TABLE_NAME, FieldNames.PackrunId), _
-      System.ComponentModel.DisplayName("False")> _
+      System.ComponentModel.Browsable(False)> _
       Public Property PackrunId(Optional ByVal arithOperator As String = "=") As Integer
          Get
             ' Passes 0 as the default argument and ignores arithOperator.

@@ -727,7 +727,7 @@ Public Class vw_PalletAllocation
             ' PalletToPalletIndicator WHERE (PalletIndicatorId IN (3,7))))". Any pallet linked
             ' to at least one listed indicator matches.
             suffix &= String.Format(" AND ({0} IN (SELECT PalletId FROM PalletToPalletIndicator WHERE ({1} IN ({2}))))",
-                                    FieldNames.PalletId, "PalletIndicatorId", Join(intsAsObjects.ToArray, ","))
+                                    FieldNames.PalletId, "PalletIndicatorId", If(intsAsObjects.Count = 0, "NULL", Join(intsAsObjects.ToArray, ",")))
             ' Removing the entry must happen before the WHERE clause is rebuilt, or the
             ' generic builder would also render the indicator filter against vw_PalletTipList.
             ' The removal changes the caller's filterArgs, so reusing the same arguments for a

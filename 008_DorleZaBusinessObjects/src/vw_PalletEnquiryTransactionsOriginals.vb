@@ -220,7 +220,7 @@ Public Class vw_PalletEnquiryTransactionsOriginals
 		Public Const Room As String = "Room"
 		Public Const Row As String = "Row"
 		Public Const Column As String = "Column"
-		Public Const OpenRecordSelect As String = "SELECT  PalletId, Date, TransTypeDescription, PalletNumber, Reference, CustomOrderNumber, AppUserName, Quantity, Room, Row, Column FROM dbo.vw_PalletEnquiryTransactionsOriginals"
+		Public Const OpenRecordSelect As String = "SELECT  PalletId, Date, TransTypeDescription, PalletNumber, Reference, CustomOrderNumber, AppUserName, Quantity, Room, Row, [Column] FROM dbo.vw_PalletEnquiryTransactionsOriginals"
 
 		''' <summary>
 		''' The array order must match ListAsDataTableColumnIndex, e.g. index 1 is Date.

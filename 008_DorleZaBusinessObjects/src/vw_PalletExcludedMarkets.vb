@@ -67,7 +67,7 @@ Public Class vw_PalletExcludedMarkets
         Dim groupByClause As String = String.Empty
         Dim orderByClause As String = String.Empty
         Dim dt As DataTable
-        Dim sql As String = "SELECT  dbo.vw_PalletExcludedMarkets.PalletId, dbo.vw_PalletExcludedMarkets.MarketCode, dbo.vw_PalletExcludedMarkets.MarketDescription FROM dbo.vw_PalletExcludedMarkets"
+        Dim sql As String = "SELECT  dbo.vw_PalletExcludedMarkets.PalletId, dbo.vw_PalletExcludedMarkets.PalletNumber, dbo.vw_PalletExcludedMarkets.MarketDescription FROM dbo.vw_PalletExcludedMarkets"
 
         whereClause = Torvovia.Core.Data.CreateWhereFromArrayList(filterArgs)
 

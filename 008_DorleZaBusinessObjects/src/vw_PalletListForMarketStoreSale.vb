@@ -426,7 +426,7 @@ Public Class vw_PalletListForMarketStoreSale
         Public Const OrderUnitTypeId As String = "OrderUnitTypeID"
 
 
-        Public Const OpenRecordSelect = "SELECT  PalletId, PalletNumber, FacilityId, PalletTypeID, Pallet Type, PalletStatusID, Units, PackedDate, PackWeight, CountUnitsAtPalletLevel, ProductId, SupplierId, ProductWeight, OrderUnitTypeID FROM dbo.vw_PalletListForMarketStoreSale"
+        Public Const OpenRecordSelect = "SELECT  PalletId, PalletNumber, FacilityId, PalletTypeID, [Pallet Type], PalletStatusID, Units, PackedDate, PackWeight, CountUnitsAtPalletLevel, ProductId, SupplierId, ProductWeight, OrderUnitTypeID FROM dbo.vw_PalletListForMarketStoreSale"
         Public Shared Function ToArray As String()
             Dim ar As String()
             ' ReDim takes the upper bound, so ar(13) holds 14 names, one per column, in the

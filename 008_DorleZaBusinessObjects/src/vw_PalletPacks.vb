@@ -180,10 +180,10 @@ Public Class vw_PalletPacks
                                    iReceiptNumber = iPack.InwardsReceipt.InwardsReceiptNumber
                                End If
                            Else
-                               ' The number kept depends on row order. A pack without a receipt
-                               ' sets "N/A". A later pack in the group whose receipt is newer
-                               ' than lastDate sets it back to a receipt number.
-                               iReceiptNumber = "N/A"
+                               ' A pack without a receipt sets "N/A" only while no receipt number
+                               ' has been found in the group. A later pack in the group whose
+                               ' receipt is newer than lastDate sets it back to a receipt number.
+                               If iReceiptNumber = "" Then iReceiptNumber = "N/A"
                            End If
 
                        Next

@@ -296,9 +296,9 @@ Public Class vw_PalletProductListSimple
         ' The two new columns are appended after the selected ones, so the
         ' ListAsDataTableColumnIndex positions still hold.
         Dim dt = Me.ListAsDataTable(filterArgs)
-        ' Columns added by name only are typed as String, so SortOrder and Quantity hold their
-        ' values as text.
-        dt.Columns.Add("SortOrder")
+        ' SortOrder is typed as Integer. Quantity is added by name only, so it is typed as String
+        ' and holds its values as text.
+        dt.Columns.Add("SortOrder", GetType(Integer))
         dt.Columns.Add("Quantity")
         For Each r As DataRow In dt.Rows
             ' The Dictionary indexer throws KeyNotFoundException when a pallet number is not a

@@ -483,7 +483,7 @@ Public Class vw_PaymentAccountCostCalculation
 
 		Public Property DespatchProductSummaryId(Optional arithOperator As String = "=") As Long
 			Get
-				Return GetFilterValue(Of Integer)(TABLE_NAME, FieldNames.DespatchProductSummaryId, 0)
+				Return GetFilterValue(Of Long)(TABLE_NAME, FieldNames.DespatchProductSummaryId, 0L)
 			End Get
 			Set(value As Long)
 				SetFilter(TABLE_NAME, FieldNames.DespatchProductSummaryId, DbType.Int64, value, arithOperator)

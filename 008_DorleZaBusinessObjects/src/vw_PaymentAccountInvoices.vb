@@ -283,8 +283,7 @@ Public Class vw_PaymentAccountInvoices
             End Set
         End Property
         ''' <summary>
-        ''' IsZeroPriced can be filtered on even though ListAsDataTable neither selects it nor
-        ''' groups by it.
+        ''' IsZeroPriced can be filtered on, and ListAsDataTable both selects it and groups by it.
         ''' </summary>
         Property IsZeroPriced(Optional ByVal arithOperator As String = "=") As Boolean
             Get
@@ -374,8 +373,9 @@ Public Class vw_PaymentAccountInvoices
         sqlSelect = sqlSelect & ", dbo.vw_PaymentAccountInvoices.PaymentTypeCode, dbo.vw_PaymentAccountInvoices.PaymentTypeDescription, dbo.vw_PaymentAccountInvoices.PaymentInvoiceId"
         sqlSelect = sqlSelect & ", dbo.vw_PaymentAccountInvoices.PaymentAccountPaymentId, dbo.vw_PaymentAccountInvoices.Selected, dbo.vw_PaymentAccountInvoices.PaymentGroupId"
         sqlSelect = sqlSelect & ", dbo.vw_PaymentAccountInvoices.PaymentGroupCode, dbo.vw_PaymentAccountInvoices.PaymentGroupDescription, dbo.vw_PaymentAccountInvoices.InvoiceNumber"
-        ' Amount is the only aggregated column. IsZeroPriced is left out of both the SELECT and
-        ' the GROUP BY, so rows that differ only in IsZeroPriced are merged into one summed row.
+        sqlSelect = sqlSelect & ", dbo.vw_PaymentAccountInvoices.IsZeroPriced"
+        ' Amount is the only aggregated column. IsZeroPriced is in both the SELECT and the
+        ' GROUP BY, so the columns follow the order of ListAsDataTableColumnIndex.
         sqlSelect = sqlSelect & ", SUM(dbo.vw_PaymentAccountInvoices.Amount) AS Amount FROM dbo.vw_PaymentAccountInvoices"
         Dim dt As DataTable
         ' Every non-aggregated column in the SELECT must also appear here, or SQL Server rejects
@@ -388,6 +388,7 @@ Public Class vw_PaymentAccountInvoices
         ' invoices.
         groupBy = groupBy & ", dbo.vw_PaymentAccountInvoices.PaymentAccountPaymentId, dbo.vw_PaymentAccountInvoices.Selected, dbo.vw_PaymentAccountInvoices.PaymentGroupId"
         groupBy = groupBy & ", dbo.vw_PaymentAccountInvoices.PaymentGroupCode, dbo.vw_PaymentAccountInvoices.PaymentGroupDescription, dbo.vw_PaymentAccountInvoices.InvoiceNumber"
+        groupBy = groupBy & ", dbo.vw_PaymentAccountInvoices.IsZeroPriced"
         Try
             'Get the data
             Using dbCommand As DbCommand = CreateCommand(mSysArgs, mdbTransaction, filterArgs, sqlSelect, whereClause, orderBy, groupBy)

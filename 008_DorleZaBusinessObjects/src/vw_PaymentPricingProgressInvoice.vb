@@ -286,7 +286,7 @@ End Function
            & vbNewLine _
            & "                    AND PaymentInvoiceLine.OverridePaymentInvoiceLineId <= 0" _
            & vbNewLine _
-           & "                    AND PaymentAccountPayment.PaymentGroupId = @PaymentGroupId" _
+           & "                    AND PaymentAccountPayment.PaymentGroupId = (SELECT pg.PaymentGroupId FROM PaymentAccountPayment pg WHERE pg.PaymentAccountPaymentId = @CurrentPaymentId)" _
            & vbNewLine _
            & "	            GROUP BY 	" _
            & vbNewLine _

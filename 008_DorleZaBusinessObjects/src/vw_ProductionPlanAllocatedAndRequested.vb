@@ -723,7 +723,7 @@ Public Class vw_ProductionPlanAllocatedAndRequested
         Public Const AllocatedQuantity As String = "Allocated Quantity"
         Public Const BrandId As String = "BrandID"
         Public Const BrandDescription As String = "BrandDescription"
-        Public Const OpenRecordSelect As String = "SELECT  ProductionPlanRequestLineId, ProductionPlanId, SupplierId, SupplierDescription, SupplierModuleId, SupplierModuleDescription, PlantingId, PlantingCode, BatchId, BatchCode, ProductId, ProductDescription, ProduceId, ProduceDescription, VarietyId, VarietyDescription, GradeId, GradeDescription, ProductSizeId, ProductSizeDescription, HandlingUnitId, HandlingUnitDescription, HarvestDate, PackDate, Instore Quantity, RequestedQuantity, Allocated Quantity, BrandID, BrandDescription FROM dbo.vw_ProductionPlanAllocatedAndRequested"
+        Public Const OpenRecordSelect As String = "SELECT  ProductionPlanRequestLineId, ProductionPlanId, SupplierId, SupplierDescription, SupplierModuleId, SupplierModuleDescription, PlantingId, PlantingCode, BatchId, BatchCode, ProductId, ProductDescription, ProduceId, ProduceDescription, VarietyId, VarietyDescription, GradeId, GradeDescription, ProductSizeId, ProductSizeDescription, HandlingUnitId, HandlingUnitDescription, HarvestDate, PackDate, [Instore Quantity], RequestedQuantity, [Allocated Quantity], BrandID, BrandDescription FROM dbo.vw_ProductionPlanAllocatedAndRequested"
 
         ''' <summary>
         ''' Returns the column names in the same order as ListAsDataTableColumnIndex and the

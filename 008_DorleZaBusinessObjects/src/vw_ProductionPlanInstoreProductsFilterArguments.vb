@@ -513,7 +513,7 @@ Partial Public Class vw_ProductionPlanInstoreProducts
 		''' <summary>
 		''' Lists all 35 fields above, in the same order as ToArray.
 		''' </summary>
-		Public Const OpenRecordSelect As String = "SELECT  SupplierId, SupplierCode, SupplierDescription, SupplierModuleId, SupplierModuleCode, SupplierModuleDescription, PlantingId, PlantingCode, BatchId, BatchCode, ProductId, ProductCode, ProductDescription, ProduceId, ProduceCode, ProduceDescription, VarietyId, VarietyCode, VarietyDescription, GradeId, GradeCode, GradeDescription, ProductSizeId, ProductSizeCode, ProductSizeDescription, HandlingUnitId, HandlingUnitCode, HandlingUnitDescription, BrandID, BrandCode, BrandDescription, HarvestDate, PackDate, Instore Quantity, Allocated Quantity FROM dbo.vw_ProductionPlanInstoreProducts"
+		Public Const OpenRecordSelect As String = "SELECT  SupplierId, SupplierCode, SupplierDescription, SupplierModuleId, SupplierModuleCode, SupplierModuleDescription, PlantingId, PlantingCode, BatchId, BatchCode, ProductId, ProductCode, ProductDescription, ProduceId, ProduceCode, ProduceDescription, VarietyId, VarietyCode, VarietyDescription, GradeId, GradeCode, GradeDescription, ProductSizeId, ProductSizeCode, ProductSizeDescription, HandlingUnitId, HandlingUnitCode, HandlingUnitDescription, BrandID, BrandCode, BrandDescription, HarvestDate, PackDate, [Instore Quantity], [Allocated Quantity] FROM dbo.vw_ProductionPlanInstoreProducts"
 		''' <summary>
 		''' Builds a new array on every call, so callers may change it without affecting later
 		''' calls. The order matches ListAsDataTableColumnIndex, so

@@ -289,10 +289,12 @@ Public Class vw_PurchaseOrderGroupsData
 
 
             For Each row As DataRow In dataTable.Rows
-                ' The comparisons are strict, so an invoice dated exactly on a group's StartDate
-                ' or EndDate is not counted in that group. If two groups for the same supplier
-                ' have overlapping dates, both count the shared invoices.
-                Dim invoiceRows = (From x As DataRow In invoiceDataTable Where CInt(x("SupplierId")) = CInt(row("SupplierId")) And CDate(x("InvoiceDate")) > CDate(row("StartDate")) And CDate(x("InvoiceDate")) < CDate(row("EndDate")))
+                ' Whole days, inclusive, as InvoiceDateRangeSet gives the query above and the
+                ' ungrouped listing: an invoice dated any time on a group's StartDate or EndDate
+                ' day is counted in that group, whatever time of day those dates carry (AddNew
+                ' keeps the time of Now in them). If two groups for the same supplier have
+                ' overlapping dates, both count the shared invoices.
+                Dim invoiceRows = (From x As DataRow In invoiceDataTable Where CInt(x("SupplierId")) = CInt(row("SupplierId")) And CDate(x("InvoiceDate")) >= CDate(row("StartDate")).StartOfDay() And CDate(x("InvoiceDate")) <= CDate(row("EndDate")).EndOfDay())
                 If invoiceRows.Count = 0 Then
                     ' The view's Total is always replaced, either by the invoice sums or by 0 when
                     ' no invoice matches.
@@ -325,7 +327,7 @@ Public Class vw_PurchaseOrderGroupsData
 
                             'Current Profit Percentage
 
-                            If row.NzDec("SalesTotal") <> 0 Then
+                            If (From dr As DataRow In aggregateDataRows Select dr.NzDec("SalesTotal")).Sum <> 0 Then
                                 ' Both percentages are fractions, not percentages, and use only
                                 ' product lines with non-zero sales, while the totals above
                                 ' include sundries. Example: product sales of 200 and 150 with GST
@@ -528,10 +530,10 @@ Public Class vw_PurchaseOrderGroupsData
                     ' first row.
                     If CInt(gstRate.ID) = 0 OrElse (CDate(group.ElementAtOrDefault(0).Item("OrderInvoiceDate")) > gstRate.EndDate OrElse CDate(group.ElementAtOrDefault(0).Item("OrderInvoiceDate")) < gstRate.StartDate) Then
                         Dim gstRateFilterArguments As New GSTRate.FilterArguments
-                        ' The lookup needs StartDate < date < EndDate strictly, so a date equal to
-                        ' either bound does not match by this filter.
-                        gstRateFilterArguments.StartDate("<") = CDate(group.ElementAtOrDefault(0).Item("OrderInvoiceDate"))
-                        gstRateFilterArguments.EndDate(">") = CDate(group.ElementAtOrDefault(0).Item("OrderInvoiceDate"))
+                        ' The lookup needs StartDate <= date <= EndDate, so a date equal to
+                        ' either bound matches by this filter.
+                        gstRateFilterArguments.StartDate("<=") = CDate(group.ElementAtOrDefault(0).Item("OrderInvoiceDate"))
+                        gstRateFilterArguments.EndDate(">=") = CDate(group.ElementAtOrDefault(0).Item("OrderInvoiceDate"))
                         gstRate.OpenRecordByFilterArguments(gstRateFilterArguments)
                     End If
                     ' Each receipt is split by sundry flag, ABDescription, AccountingBranch and

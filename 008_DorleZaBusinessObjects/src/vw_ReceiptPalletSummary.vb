@@ -634,10 +634,12 @@ Public Class vw_ReceiptPalletSummary
 
        Dim retVal As DataTable
        Dim unitWeightSql As String = ", dbo.vw_ReceiptPalletSummary.[Unit Weight]"
+       Dim unitWeightGroupBySql As String = ", dbo.vw_ReceiptPalletSummary.[Unit Weight]"
        If determinePackWeightUsingGrossWeight Then
            ' The column is aliased to Unit Weight so callers read the same column name whichever
            ' weight source is chosen.
            unitWeightSql = ", dbo.vw_ReceiptPalletSummary.[Pack Weight] AS [Unit Weight]"
+           unitWeightGroupBySql = ", dbo.vw_ReceiptPalletSummary.[Pack Weight]"
        End If
 
        selectSql = "SELECT " &
@@ -680,7 +682,7 @@ Public Class vw_ReceiptPalletSummary
                "dbo.vw_ReceiptPalletSummary.[Pack Type], " &
                "dbo.vw_ReceiptPalletSummary.[Count], " &
                "dbo.vw_ReceiptPalletSummary.[Growing Method], " &
-               "dbo.vw_ReceiptPalletSummary.SubVarietyCode"
+               "dbo.vw_ReceiptPalletSummary.SubVarietyCode" & unitWeightGroupBySql
 
        ' No sort order is set, so the database decides the row order.
        Try

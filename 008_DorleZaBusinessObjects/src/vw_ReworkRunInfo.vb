@@ -364,7 +364,7 @@ Public Class vw_ReworkRunInfo
         Public Const Pallet As String = "Pallet"
         Public Const CustomerGroupId As String = "CustomerGroupId"
         Public Const CreatedDateTime As String = "CreatedDateTime"
-        Public Const OpenRecordSelect As String = "SELECT  ReworkRunId, Rework Run, Start Date Time, End Date Time, Batch, ReworkRunPackId, Pack, Product, Rework Result, ReworkResultId, PackId, Completed, Pallet, CustomerGroupId, CreatedDateTime FROM dbo.vw_ReworkRunInfo"
+        Public Const OpenRecordSelect As String = "SELECT  ReworkRunId, [Rework Run], [Start Date Time], [End Date Time], Batch, ReworkRunPackId, Pack, Product, [Rework Result], ReworkResultId, PackId, Completed, Pallet, CustomerGroupId, CreatedDateTime FROM dbo.vw_ReworkRunInfo"
 
         ''' <summary>
         ''' This returns the names in view column order, the same order as

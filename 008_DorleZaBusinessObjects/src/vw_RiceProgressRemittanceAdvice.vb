@@ -1131,11 +1131,11 @@ dbo.vw_RiceProgressRemittanceAdvice.Type desc"
 
 		For Each currentRow As DataRow In sourceTable.Rows
 
-            ' Payment rows match on both PaymentAccountId and PlantingId. When several non-freight
-            ' rows match one source row, each overwrites the last, so only the final match's
-            ' values remain.
+            ' Payment rows match on both PaymentAccountId and PlantingId. Each progress invoice
+            ' holds season-to-date figures, so matches are taken oldest first by invoice date and
+            ' the latest non-freight match's values remain.
             For Each paymentRow In progressPaymentsTable.AsEnumerable().Where(Function(dr) dr.NzInt("PaymentAccountId") = currentRow.NzInt("PaymentAccountId") AndAlso
-                                                                                       dr.NzInt("PlantingId") = currentRow.NzInt("PlantingId"))
+                                                                                       dr.NzInt("PlantingId") = currentRow.NzInt("PlantingId")).OrderBy(Function(dr) dr.Nz(Of DateTime)("InvoiceDate", Date.MinValue)).ThenBy(Function(dr) dr.Nz(Of DateTime)("CreatedDateTime", Date.MinValue))
 
                 Dim freightChargeTypeId As Integer = paymentRow.NzInt("FreightChargeTypeId")
                 ' 2 is the FreightChargeTypeId that the progress SQL labels 'RET'. Such a payment

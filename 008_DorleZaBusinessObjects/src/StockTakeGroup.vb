@@ -1067,6 +1067,7 @@ Public Class StockTakeGroup
                     For row As Integer = 0 To checkedValues.Length - 1
                         val = CInt(checkedValues(row))
                         .ClearFilterParameters()
+                        .Id() = val
                         If Not RecordExists(filterArgs) Then
 
                             'Add the new record

@@ -536,6 +536,7 @@ Partial Public Class StorageType
 
             'Activate selected records
             .ClearFilterParameters()
+            .Id("=") = SaveChildId
             If Not (RecordExists(filterArgs)) Then
               AddNew()
 

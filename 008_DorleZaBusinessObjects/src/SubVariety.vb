@@ -808,7 +808,7 @@ Public Class SubVariety
                 Catch ex As Exception
                     If TypeOf (ex) Is System.Data.SqlClient.SqlException Then
                         Dim sqlex As System.Data.SqlClient.SqlException = CType(ex, System.Data.SqlClient.SqlException)
-                        ' SqlExceptions with this error code are reported through the foreign key
+                        ' SqlExceptions with this error number are reported through the foreign key
                         ' message builder. All other exceptions get the generic message below.
                         If sqlex.Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)

@@ -481,6 +481,7 @@ Public Class SubVarietyGroup
             For iIdx = 0 To checkedValues.Length - 1
                 Dim iId As Integer = CInt(checkedValues(iIdx))
                 .ClearFilterParameters()
+                .Id("=") = iId
                 If RecordExists(filterArgs) = False Then
                     'Not found so add this one
                     AddNew()
@@ -703,7 +704,7 @@ Public Class SubVarietyGroup
 
         Catch ex As Exception
             If TypeOf (ex) Is SqlException Then
-                ' Only this error code is turned into a foreign-key message; any other failure
+                ' Only this error number is turned into a foreign-key message; any other failure
                 ' returns the raw exception message.
                 If CType(ex, SqlException).Number = 547 Then
                     Return New MethodResult(Torvovia.Core.CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)

@@ -951,6 +951,7 @@ Public Class SundryCostType
 
                 'Check record doesn't already exist
                 .ClearFilterParameters()
+                .Id = value
                 If RecordExists(filterArgs) Then Continue For
 
                 AddNew()

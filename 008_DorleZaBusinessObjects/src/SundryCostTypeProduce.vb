@@ -631,8 +631,8 @@ Public Class SundryCostTypeProduce
         Dim errors As New System.Collections.Generic.List(Of Torvovia.Interfaces.IValidateRecordResult)
         ' Errors are collected rather than thrown, so a missing cost type and a missing produce
         ' are reported together.
-        If SundryCostTypeId = 0 Then errors.Add(New Torvovia.Core.ValidateRecordResult(SundryCostTypeProduce.DISPLAY_FIELDNAME, "Sundry Cost Type must be specified."))
-        If ProduceId = 0 Then errors.Add(New Torvovia.Core.ValidateRecordResult("ProduceId", "Produce must be specified."))
+        If SundryCostTypeId = 0 OrElse SundryCostTypeId = -1 Then errors.Add(New Torvovia.Core.ValidateRecordResult(SundryCostTypeProduce.DISPLAY_FIELDNAME, "Sundry Cost Type must be specified."))
+        If ProduceId = 0 OrElse ProduceId = -1 Then errors.Add(New Torvovia.Core.ValidateRecordResult("ProduceId", "Produce must be specified."))
         Return errors
     End Function
     Protected Overridable Sub ValidateRecordUsingDatabase(ByVal errors As Generic.List(Of IValidateRecordResult))

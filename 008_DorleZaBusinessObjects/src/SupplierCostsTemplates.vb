@@ -1456,9 +1456,10 @@ Public Class SupplierCostsTemplates : Inherits BaseBusinessClass
             filterArgs.OperationalCostTemplateId() = id
             If aSupplierCostsTemplates.OpenRecordByFilterArguments(filterArgs).Result = IMethodResult.MethodResultStatus.Successful Then
                 aSupplierCostsTemplates.EnforceDelete = True
-                ' The result of each delete is not checked, so a failed removal does not stop
-                ' the loop or change the return value.
-                aSupplierCostsTemplates.DeleteRecord(aSupplierCostsTemplates.ID, False, False)
+                ' The first failed removal returns False at once.
+                If aSupplierCostsTemplates.DeleteRecord(aSupplierCostsTemplates.ID, False, False).Result <> IMethodResult.MethodResultStatus.Successful Then
+                    Return False
+                End If
             End If
         Next
         ' add new records

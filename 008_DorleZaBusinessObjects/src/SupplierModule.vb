@@ -2238,7 +2238,10 @@ Public Class SupplierModule
 			' remaining plantings.
 			For Each myObject As Planting In myObjects
 				myObject.GenerateCode()
-				myObject.SaveRecord()
+				Dim plantingResult As IMethodResult = myObject.SaveRecord()
+				If plantingResult.Result <> IMethodResult.MethodResultStatus.Pass Then
+					mSysArgs.ShowErr(Me, plantingResult.ErrorMessage)
+				End If
 			Next
 
 		Catch ex As Exception

@@ -1329,12 +1329,12 @@ Partial Public Class SupplierModulePickerGroup
         Dim where As String = CreateWhereFromArrayList(filterArgs)
         Dim li As New List(Of Integer)
         Using myDbCommand As DbCommand = CreateCommand(sysArgs.Db, Nothing, filterArgs, sql, where, "", other)
-            Dim reader As DbDataReader = ExecuteReader(sysArgs, Nothing, myDbCommand)
-            While reader.Read
-                ' GetInt32 throws if PickerGroupId is NULL in a returned row.
-                li.Add(reader.GetInt32(reader.GetOrdinal("PickerGroupId")))
-            End While
-            reader = Nothing
+            Using reader As DbDataReader = ExecuteReader(sysArgs, Nothing, myDbCommand)
+                While reader.Read
+                    ' GetInt32 throws if PickerGroupId is NULL in a returned row.
+                    li.Add(reader.GetInt32(reader.GetOrdinal("PickerGroupId")))
+                End While
+            End Using
         End Using
         Return li
     End Function
@@ -1351,14 +1351,16 @@ Partial Public Class SupplierModulePickerGroup
         ' EnforceDelete is set before the delete, so GetDeleteFilterArguments clears the filter
         ' parameters and the filter holds only the module id.
         Dim savedPickerGroup = New SupplierModulePickerGroup(sysArgs) With {.EnforceDelete = True}
-        savedPickerGroup.DeleteRecordsBySupplierModuleId(supplierModuleId, False, True)
+        Dim mr As IMethodResult = savedPickerGroup.DeleteRecordsBySupplierModuleId(supplierModuleId, False, True)
+        If mr.Result <> MethodResultStatus.Successful Then Return mr
         For Each pickerGroupId As Integer In pickerGroupIds
             ' AddNew gives a fresh row with mbIsNew True on each pass, so every SaveRecord inserts
             ' rather than updating the previous row.
             savedPickerGroup.AddNew()
             savedPickerGroup.SupplierModuleId = supplierModuleId
             savedPickerGroup.PickerGroupId = pickerGroupId
-            savedPickerGroup.SaveRecord()
+            mr = savedPickerGroup.SaveRecord()
+            If mr.Result <> MethodResultStatus.Successful Then Return mr
         Next
         savedPickerGroup = Nothing
 

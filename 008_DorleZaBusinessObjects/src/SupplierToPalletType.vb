@@ -680,10 +680,10 @@ Public Class SupplierToPalletType
     ''' </summary>
     Public Overrides Function ValidateRecord() As System.Collections.Generic.List(Of IValidateRecordResult)
         Dim err As New List(Of IValidateRecordResult)
-        If SupplierId = Nothing Then
+        If SupplierId = Nothing OrElse SupplierId = -1 Then
             err.Add(New ValidateRecordResult(FieldNames.SupplierId, "Supplier must be specified."))
         End If
-        If PalletTypeId = Nothing Then
+        If PalletTypeId = Nothing OrElse PalletTypeId = -1 Then
             err.Add(New ValidateRecordResult(FieldNames.PalletTypeId, "Pallet Type must be specified."))
         End If
 

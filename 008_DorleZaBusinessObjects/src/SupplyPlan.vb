@@ -263,13 +263,13 @@ Public ReadOnly Property CreatedDateTime() As DateTime
         End Set
     End Property
     ''' <summary>
-    ''' Every read builds a new SupplyPlanLine and queries again. The plan's CreatedDateTime is
-    ''' passed in the same position that ReActivateChildRecords uses for its deleted-date cutoff.
+    ''' Every read builds a new SupplyPlanLine and queries again. The current time is passed as
+    ''' the deleted-date cutoff, so only lines not yet deleted are returned.
     ''' </summary>
     Public ReadOnly Property SupplyPlanLines As List(Of BusinessObjects.SupplyPlanLine)
         Get
             Dim oSupplyPlanLine As New SupplyPlanLine(Me.mSysArgs, Me.mDbTransaction)
-            Return oSupplyPlanLine.ListAsSupplyPlanLinesBySupplyPlanId(Me.ID, Me.CreatedDateTime)
+            Return oSupplyPlanLine.ListAsSupplyPlanLinesBySupplyPlanId(Me.ID, DateTime.Now())
         End Get
     End Property
 #End Region
@@ -1435,9 +1435,18 @@ Public ReadOnly Property CreatedDateTime() As DateTime
             End If
         End With
         Dim suppPlan As New SupplyPlan(mSysArgs, mDbTransaction)
-        suppPlan.OpenRecordByFilterArguments(filterArgs)
+        Dim myResult As IMethodResult = suppPlan.OpenRecordByFilterArguments(filterArgs)
+        ' No active plan with this code: nothing to deactivate. Any other failure is raised, so
+        ' the caller does not go on as if the code had been deactivated.
+        If myResult.Result = IMethodResult.MethodResultStatus.RecordNotFound Then Exit Sub
+        If myResult.Result <> IMethodResult.MethodResultStatus.Success Then
+            Throw New ApplicationException(myResult.ErrorMessage)
+        End If
         suppPlan.Active = False
-        suppPlan.SaveRecord()
+        myResult = suppPlan.SaveRecord()
+        If myResult.Result <> IMethodResult.MethodResultStatus.Success Then
+            Throw New ApplicationException(myResult.ErrorMessage)
+        End If
     End Sub
 
     Function GetNewVersion(code As String) As Integer

@@ -1266,7 +1266,7 @@ Imports Torvovia.Interfaces
             Return result
         End If
 
-        Dim iso As New SupplyPlanLineIso()
+        Dim iso As New SupplyPlanLineIso(mSysArgs, mDbTransaction)
 
         For Each isoTotal As KeyValuePair(Of Tuple(Of Integer, Integer), Integer) In isoTotals
             ' A zero total gets no row, which matches ValidateRecord rejecting a Total of 0.

@@ -679,6 +679,7 @@ Public Class TagType
 
                         Dim currentWeighmentId = CInt(checkedValues(counter))
                         .ClearFilterParameters()
+                        .Id = CInt(currentWeighmentId)
 
                         If Not RecordExists(filterArgs) Then
 

@@ -499,7 +499,7 @@ Public Class TempRecorderPallet
                 End If
                 Return myMethodResult
             Case Else
-                Dim intParentId As Integer = CType(parentId, Integer) ' For data table fields which we are not saving
+                Dim intParentId As Integer = CType(parentId, Integer) ' Parent pallet id applied to each link row
                 Dim filterArgs As New FilterArguments
 
                 With filterArgs
@@ -507,10 +507,14 @@ Public Class TempRecorderPallet
                     For i As Integer = 0 To checkedValues.Length - 1
                         Dim intId As Integer = CType(checkedValues(i), Integer)
                         .ClearFilterParameters()
+                        .PalletId = intParentId
+                        .DespatchId = intId
 
                         ' our link table can have multiple rows for the same child object (Despatch, grading rule etc...), so we'll add if not check for duplicates.
                         If Not RecordExists(filterArgs) Then
                             AddNew()
+                            Me.PalletId = intParentId
+                            Me.DespatchId = intId
 
                             Dim result As IMethodResult = SaveRecord(False)
                             If result.Result <> IMethodResult.MethodResultStatus.Success Then Return result
@@ -521,7 +525,8 @@ Public Class TempRecorderPallet
                     For i As Integer = 0 To unCheckedValues.Length - 1
                         Dim intId As Integer = CType(unCheckedValues(i), Integer)
                         .ClearFilterParameters()
-                        .Id = intId
+                        .PalletId = intParentId
+                        .DespatchId = intId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete is left True on this instance after the loop, which
                             ' changes later DeleteRecord and GetDeleteFilterArguments behaviour.
@@ -640,11 +645,11 @@ Public Class TempRecorderPallet
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
 
         ' Every failing field is collected rather than stopping at the first. The -1 defaults for
-        ' PalletId and DespatchId are not zero.
+        ' PalletId and DespatchId count as not specified.
         Dim issues As New List(Of IValidateRecordResult)
 
-        If PalletId = 0 Then issues.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Pallet must be specified."))
-        If DespatchId = 0 Then issues.Add(New ValidateRecordResult("DespatchId", "Despatch must be specified."))
+        If PalletId <= 0 Then issues.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Pallet must be specified."))
+        If DespatchId <= 0 Then issues.Add(New ValidateRecordResult("DespatchId", "Despatch must be specified."))
         If DespatchTempRecorder = 0 Then issues.Add(New ValidateRecordResult("DespatchTempRecorder", "Despatch Temp Recorder must be specified."))
         ' Empty is the column default, and the setter turns whitespace-only input into empty.
         If String.IsNullOrEmpty(DespatchTempRecorderValue) Then issues.Add(New ValidateRecordResult("DespatchTempRecorderValue", "Despatch Temp Recorder Value must be specified."))

@@ -417,7 +417,7 @@ Public Class TemperatureType
 				End If
 				Try
 					' put the data into the cmd object
-					Dim cmd As System.Data.Common.DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
+					Using cmd As System.Data.Common.DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
 					' Zero rows affected means the UPDATE's WHERE on TemperatureTypeId and
 					' ConcurTimeStamp matched nothing, so another user changed or removed the row
 					' after it was read. ReOpenRequired tells the caller to reload before trying
@@ -432,6 +432,7 @@ Public Class TemperatureType
 					' The new stamp must be stored here. Otherwise the next update sends the old
 					' stamp, matches no row and reports a write conflict on its own change.
 					If "ConcurTimeStamp".Length > 0 Then mDataRow("ConcurTimeStamp") = mDb.GetParameterValue(cmd, "ConcurTimeStamp")
+					End Using
 					' create an audit log record
 					SaveRecordAudit(actionType)
 					' accept changes made to this row

@@ -475,12 +475,12 @@ Public Class TemplateGraderSetup
     End Property
 
     ''' <summary>
-    ''' Runs a new list call on every read, using CreatedDateTime as the cut-off date argument.
+    ''' Runs a new list call on every read, using Now as the cut-off date argument.
     ''' </summary>
     Public ReadOnly Property TemplateGraderSetupToGraders As List(Of TemplateGraderSetupToGrader)
         Get
             Dim thischild = New TemplateGraderSetupToGrader(mSysArgs, mDbTransaction)
-            Return thischild.ListAsTemplateGraderSetupToGradersByTemplateGraderSetupId(ID, CreatedDateTime)
+            Return thischild.ListAsTemplateGraderSetupToGradersByTemplateGraderSetupId(ID, Now)
         End Get
     End Property
 #End Region

@@ -645,7 +645,7 @@ Public Class TemplateGraderSetupToGrader
         If TemplateGraderSetupId = 0 Then
             result.Add(New ValidateRecordResult(FieldNames.TemplateGraderSetupId, "Template Grader Setup must be specified."))
         End If
-        If GraderId = 0 Then
+        If GraderId = 0 OrElse GraderId = -1 Then
             result.Add(New ValidateRecordResult(FieldNames.GraderId, "Grader must be specified."))
         End If
         Return result

@@ -572,12 +572,13 @@ Public Class TemplatePackJobPalletIndicator
     'Validation
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
         Dim validationErrors As New List(Of IValidateRecordResult)
-        ' Zero counts as "not chosen" for both foreign keys. These checks run before the database
+        ' Zero counts as "not chosen" for both foreign keys, and so does -1 for the pallet
+        ' indicator. These checks run before the database
         ' concurrency check in SaveRecord.
         If Me.TemplatePackJobId = 0 Then
             validationErrors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Template Pack Job must be specified."))
         End If
-        If Me.PalletIndicatorId = 0 Then
+        If Me.PalletIndicatorId = 0 OrElse Me.PalletIndicatorId = -1 Then
             validationErrors.Add(New ValidateRecordResult("PalletIndicatorId", "Pallet Indicator must be specified."))
         End If
         Return validationErrors
@@ -1230,11 +1231,11 @@ Public Class TemplatePackJobPalletIndicator
         ' open.
         Using myCmd As DbCommand = Torvovia.Core.Data.CreateCommand(sysArgs.Db, Nothing, filterargs, selectstr, whereClause, "", clause)
 
-            Dim reader As DbDataReader = Torvovia.Core.Data.ExecuteReader(sysArgs, Nothing, myCmd)
-            While reader.Read
-                palletIndicatorIds.Add(reader.GetInt32(reader.GetOrdinal("PalletIndicatorId")))
-            End While
-            reader = Nothing
+            Using reader As DbDataReader = Torvovia.Core.Data.ExecuteReader(sysArgs, Nothing, myCmd)
+                While reader.Read
+                    palletIndicatorIds.Add(reader.GetInt32(reader.GetOrdinal("PalletIndicatorId")))
+                End While
+            End Using
         End Using
 
         Return palletIndicatorIds
@@ -1246,7 +1247,8 @@ Public Class TemplatePackJobPalletIndicator
         ' EnforceDelete must be set before this call, because GetDeleteFilterArguments reads it to
         ' clear the default deleted-date filter. Links for the job that were already soft-deleted
         ' are then removed as well, and the job's set is fully replaced rather than merged.
-        packjobpri.DeleteRecordsByTemplatePackJobId(packjobId, False, True)
+        Dim rResult As IMethodResult = packjobpri.DeleteRecordsByTemplatePackJobId(packjobId, False, True)
+        If rResult.Result <> IMethodResult.MethodResultStatus.Success Then Return rResult
 
         ' Every element of indicatorIds is converted to Integer as it is read, so a non-numeric
         ' element throws InvalidCastException partway through, after the old links are already
@@ -1257,7 +1259,8 @@ Public Class TemplatePackJobPalletIndicator
             packjobpri.AddNew()
             packjobpri.TemplatePackJobId = packjobId
             packjobpri.PalletIndicatorId = indicatorId
-            packjobpri.SaveRecord()
+            rResult = packjobpri.SaveRecord()
+            If rResult.Result <> IMethodResult.MethodResultStatus.Success Then Return rResult
         Next
         packjobpri = Nothing
 

@@ -716,11 +716,11 @@ Public Class ThroughputChargeRate
         Dim valErrs As New List(Of IValidateRecordResult)
 
         ' All three ids are checked before returning so one call reports every missing field.
-        If Me.ThroughputTypeId = 0 Then
+        If Me.ThroughputTypeId <= 0 Then
             valErrs.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Throughput Type must be specified."))
         End If
 
-        If Me.VarietyId = 0 Then
+        If Me.VarietyId <= 0 Then
             valErrs.Add(New ValidateRecordResult("VarietyId", "Variety must be specified."))
         End If
 

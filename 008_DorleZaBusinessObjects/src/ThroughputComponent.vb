@@ -535,6 +535,7 @@ Public Class ThroughputComponent
       For i = 0 To checkedValues.Length - 1
         itemId = CType(checkedValues(i), Integer)
         .ClearFilterParameters()
+        .Id = itemId
         If Not RecordExists(filtArgs) Then
           AddNew()
           Dim saveResult As IMethodResult = SaveRecord(False)

@@ -610,6 +610,7 @@ Public Class Trader
         Dim checkedId As Integer = CInt(checkedValues(i))
 
         .ClearFilterParameters()
+        .Id() = checkedId
 
         'Add new record
         If (Not RecordExists(filterArgs)) Then

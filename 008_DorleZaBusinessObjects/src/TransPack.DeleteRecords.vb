@@ -247,7 +247,7 @@ Partial Public Class TransPack
                     If broadCastEvents Then Broadcast(IObjectEvents.zalbeRexAction.DeletedRecord, value)
                     Return New MethodResult(IMethodResult.MethodResultStatus.Complete)
                 Catch ex As Exception
-                    ' A SqlException with this error code is turned into the application's
+                    ' A SqlException with this error number is turned into the application's
                     ' foreign-key message. Every other exception is reported with its raw message.
                     If TypeOf ex Is System.Data.SqlClient.SqlException AndAlso DirectCast(ex, System.Data.SqlClient.SqlException).Number = 547 Then
                         Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)

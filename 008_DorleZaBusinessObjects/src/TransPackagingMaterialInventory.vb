@@ -1030,9 +1030,13 @@ Public Class TransPackagingMaterialInventory
                     For n As Integer = 0 To checkedValues.Length - 1
                         Dim refId As Integer = CInt(checkedValues(n))
                         .ClearFilterParameters()
+                        .TransHeaderId("=") = parentKey
+                        .PackagingMaterialInventoryId("=") = refId
                         If Not RecordExists(filterArgs) Then
                             'If record does not exists then create a new record
                             AddNew()
+                            TransHeaderId = parentKey
+                            PackagingMaterialInventoryId = refId
 
                             Dim result As IMethodResult
                             result = Me.SaveRecord(False)
@@ -1053,7 +1057,8 @@ Public Class TransPackagingMaterialInventory
                     For n As Integer = 0 To unCheckedValues.Length - 1
                         Dim refId As Integer = CInt(unCheckedValues(n))
                         .ClearFilterParameters()
-                        .Id("=") = refId
+                        .TransHeaderId("=") = parentKey
+                        .PackagingMaterialInventoryId("=") = refId
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete is set on this object and stays set after the method
                             ' returns, so later deletes through this instance are enforced too.

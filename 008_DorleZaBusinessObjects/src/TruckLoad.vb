@@ -2210,7 +2210,7 @@ Public Class TruckLoad
             'false = not validated
             Return Not ExecuteDataTable(mDb, mDbTransaction, cmd).AsEnumerable.Any(Function(dr) _
                     (NzInt(dr, "SourceFacilityId") <> facilityId _
-                    OrElse (NzDate(dr, "DespatchDate") <> loadDate)) _
+                    OrElse (NzDate(dr, "DespatchDate")?.Date <> loadDate.Date)) _
                     OrElse NzInt(dr, "LocalTransportCompanyID") <> transportCompanyId)
         End Using
     End Function

@@ -619,6 +619,7 @@ Public Class TruckLoadDocumentPrint
                         Dim iId As Integer = CInt(checkedValues(i))
 
                         .ClearFilterParameters()
+                        .Id("=") = iId
 
                         If Not Me.RecordExists(fa) Then
                             Me.AddNew()

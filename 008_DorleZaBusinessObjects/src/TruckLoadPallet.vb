@@ -1121,7 +1121,7 @@ Public Class TruckLoadPallet
                     If TypeOf ex Is System.Data.SqlClient.SqlException Then
                         'The call to the DB responded with an error
                         Dim sqlEx As System.Data.SqlClient.SqlException = CType(ex, System.Data.SqlClient.SqlException)
-                        ' SQL errors with this error code get the foreign-key constraint message.
+                        ' SQL errors with this error number get the foreign-key constraint message.
                         ' Any other failure, SQL or not, falls through to the generic delete
                         ' message below.
                         If sqlEx.Number = 547 Then

@@ -722,9 +722,9 @@ Public Class TwoIcTransportCompanyPackagingSupplierAccount
 
     Dim errors As New List(Of IValidateRecordResult)
 
-    If TransportCompanyId = 0 Then errors.Add(New ValidateRecordResult("TransportCompanyId", "Transport Company must be specified."))
+    If TransportCompanyId <= 0 Then errors.Add(New ValidateRecordResult("TransportCompanyId", "Transport Company must be specified."))
 
-    If PackagingMaterialSupplierId = 0 Then errors.Add(New ValidateRecordResult("PackagingMaterialSupplierId", "Packaging Material Supplier must be specified."))
+    If PackagingMaterialSupplierId <= 0 Then errors.Add(New ValidateRecordResult("PackagingMaterialSupplierId", "Packaging Material Supplier must be specified."))
 
     If String.IsNullOrEmpty(AccountNumber) = True Then errors.Add(New ValidateRecordResult("AccountNumber", "Account Number must be specified."))
 
@@ -1634,8 +1634,8 @@ Public Class TwoIcTransportCompanyPackagingSupplierAccount
     With mDataTable
       Dim column As DataColumn
       column = New DataColumn("TwoICTransportCompanyPackagingSupplierAccountId", GetType(System.Int32)) : column.DefaultValue = 0 : .Columns.Add(column)
-      ' -1 means no company or supplier chosen. The lazy properties rely on it, but
-      ' ValidateRecord tests only for 0.
+      ' -1 means no company or supplier chosen. The lazy properties rely on it, and
+      ' ValidateRecord rejects it as unset.
       column = New DataColumn("TransportCompanyId", GetType(System.Int32)) : column.DefaultValue = -1 : .Columns.Add(column)
       column = New DataColumn("PackagingMaterialSupplierId", GetType(System.Int32)) : column.DefaultValue = -1 : .Columns.Add(column)
       column = New DataColumn("AccountNumber", GetType(System.String)) : column.DefaultValue = "" : .Columns.Add(column)

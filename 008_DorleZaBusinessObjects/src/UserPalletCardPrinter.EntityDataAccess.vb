@@ -766,7 +766,7 @@ Public Class UserPalletCardPrinter
 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Catch ex As Exception
-                    ' A SqlException with this error code is turned into the foreign-key
+                    ' A SqlException with this error number is turned into the foreign-key
                     ' constraint message. Any other exception gets the generic delete message with
                     ' its text.
                     If TypeOf ex Is SqlException AndAlso DirectCast(ex, SqlException).Number = 547 Then

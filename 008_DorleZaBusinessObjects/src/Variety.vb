@@ -698,6 +698,7 @@ Public Class Variety
             For iRecIndex = 0 To checkedValues.Length - 1
                 currentCheckedValue = CType(checkedValues(iRecIndex), Integer)
                 .ClearFilterParameters()
+                .Id = currentCheckedValue
                 If Not RecordExists(FilterArgs) Then
                     AddNew()
                     Result = SaveRecord(False)

@@ -417,6 +417,7 @@ Public Class Vessel
             For i As Integer = 0 To checkedValues.Length - 1
                 Dim currentVesselId As Integer = checkedValues(i)
                 .ClearFilterParameters()
+                .Id() = currentVesselId
                 If RecordExists(args) = False Then
                     'Add
                     AddNew()

@@ -657,10 +657,14 @@ Public Class VisibleCharacteristic
                     Dim obj As Integer
                     For Each obj In checkedValues
                         .ClearFilterParameters()
+                        .CharacteristicParentId("=") = lParentId
+                        .VisibleCharacteristicIds("=") = CStr(obj)
 
                         'See if record already exists, only insert it not already there
                         If Not RecordExists(filterArgs) Then
                             Me.AddNew()
+                            Me.CharacteristicParentId = lParentId
+                            Me.VisibleCharacteristicIds = CStr(obj)
 
                             ' False suppresses a broadcast for each row. The first failure returns
                             ' at once, and rows already saved in this loop stay saved.
@@ -674,7 +678,8 @@ Public Class VisibleCharacteristic
                     'Delete records which have now been reset
                     For Each obj In unCheckedValues
                         .ClearFilterParameters()
-                        .Id("=") = obj
+                        .CharacteristicParentId("=") = lParentId
+                        .VisibleCharacteristicIds("=") = CStr(obj)
 
                         If RecordExists(filterArgs) Then
                             ' EnforceDelete stays True on this instance after the loop ends.

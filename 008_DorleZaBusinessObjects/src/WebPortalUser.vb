@@ -351,7 +351,7 @@ Imports Torvovia.Interfaces
     Public Property AspUserId As Guid
         Get
             Dim obj = mDataRow("ASPUserId")
-            If obj Is Nothing Then Return Nothing
+            If obj Is Nothing OrElse IsDBNull(obj) Then Return Nothing
             Return DirectCast(obj, Guid)
         End Get
         Set(value As Guid)

@@ -762,8 +762,9 @@ Public Class WriteOffPack
 #Region " Validate Record "
 
   ''' <summary>
-  ''' All failures are collected, not just the first, and an empty list means valid. For the key
-  ''' fields only 0 counts as unset.
+  ''' All failures are collected, not just the first, and an empty list means valid. For the pack
+  ''' and the pallet only 0 counts as unset (a loose pack's write-off stores pallet -1); for the app
+  ''' user any value below 1 counts as unset.
   ''' </summary>
   Public Overrides Function ValidateRecord() As System.Collections.Generic.List(Of IValidateRecordResult)
     Dim colErrors As New System.Collections.Generic.List(Of IValidateRecordResult)
@@ -782,7 +783,7 @@ Public Class WriteOffPack
 
 
     'Ensure app user is entered
-    If Me.AppUserId = 0 Then
+    If Me.AppUserId <= 0 Then
       colErrors.Add(New Torvovia.Core.ValidateRecordResult("AppUserId", "App User must be specified."))
     End If
 

@@ -684,6 +684,7 @@ Public Class PackrunProcessingType : Inherits BaseBusinessClass
             For n = 0 To checkedValues.Length - 1
                 value2 = checkedValues(n) 'checked values  contains Id of the record to be checked
                 .ClearFilterParameters()
+                .Id() = value2
 
                 If RecordExists(filterArgs) Then Continue For
                 AddNew()

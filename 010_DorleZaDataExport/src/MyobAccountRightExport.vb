@@ -311,7 +311,7 @@ Public Class MyobAccountRightExport
 						' column defaults.
 						If gst.ID <= 0 OrElse (CDate(row("InvoiceDate")) > gst.EndDate OrElse CDate(row("InvoiceDate")) < gst.StartDate) Then
 							Dim gstargs As New GSTRate.FilterArguments
-							gstargs.StartDate("<") = CDate(row("InvoiceDate"))
+							gstargs.StartDate("<=") = CDate(row("InvoiceDate"))
 							gstargs.EndDate(">=") = CDate(row("InvoiceDate"))
 							If gst.OpenRecordByFilterArguments(gstargs).Result = IMethodResult.MethodResultStatus.Success Then
 								' Example: Total 200 at Rate 10 gives GstAmount 20.

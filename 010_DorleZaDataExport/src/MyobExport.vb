@@ -81,9 +81,9 @@ Public Class MyobExport
             If row.Item("GSTApplicable") Then
 
                 Dim gstRateArgs As New GSTRate.FilterArguments
-                ' The rate period matches when StartDate < InvoiceDate <= EndDate, so an
-                ' invoice dated exactly on a StartDate falls in the previous period.
-                gstRateArgs.StartDate("<") = row.Item("InvoiceDate")
+                ' The rate period matches when StartDate <= InvoiceDate <= EndDate, the same
+                ' inclusive bounds as GSTRate.GetGstRateByDate.
+                gstRateArgs.StartDate("<=") = row.Item("InvoiceDate")
                 gstRateArgs.EndDate(">=") = row.Item("InvoiceDate")
 
                 gSTRate.OpenRecordByFilterArguments(gstRateArgs)

@@ -715,13 +715,14 @@ Public Class SundryCostTypeGrade
   End Sub
 
 	''' <summary>
-	''' Only 0 counts as unspecified, and no database lookup happens here. The stamp is checked in
+	''' A SundryCostTypeId of 0 or the unset -1 counts as unspecified. For GradeId only 0 does, because
+	''' -1 is the seeded N/A grade. No database lookup happens here. The stamp is checked in
 	''' ValidateRecordUsingDatabase.
 	''' </summary>
 	Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)
 		Dim errors As New List(Of IValidateRecordResult)
 
-		If SundryCostTypeId = 0 Then
+		If SundryCostTypeId = 0 OrElse SundryCostTypeId = -1 Then
 			errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Sundry Cost Type must be specified."))
 		End If
 		If GradeId = 0 Then

@@ -737,10 +737,10 @@ Public Class SundryCostTypeHandlingUnit
 
     Public Overrides Function ValidateRecord() As System.Collections.Generic.List(Of Torvovia.Interfaces.IValidateRecordResult)
         Dim errors As New System.Collections.Generic.List(Of Torvovia.Interfaces.IValidateRecordResult)
-        If SundryCostTypeId = 0 Then
+        If SundryCostTypeId = 0 OrElse SundryCostTypeId = -1 Then
             errors.Add(New ValidateRecordResult(DISPLAY_FIELDNAME, "Sundry Cost Type must be specified."))
         End If
-        If HandlingUnitId = 0 Then
+        If HandlingUnitId = 0 OrElse HandlingUnitId = -1 Then
             errors.Add(New ValidateRecordResult(FieldNames.HandlingUnitId, "Handling Unit must be specified."))
         End If
 

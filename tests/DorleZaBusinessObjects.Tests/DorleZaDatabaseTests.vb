@@ -108,6 +108,18 @@ Public Class DorleZaDatabaseTests
         result = New FacilityCostsTemplate(_app.SysArgs).SaveCheckedListData(Nothing, "Facility", 2, New Object() {}, New Object() {CInt(costs.ID)}, Nothing)
         Assert.True(result.Result = IMethodResult.MethodResultStatus.Success, result.ErrorMessage)
         Assert.True(New FacilityCostsTemplate(_app.SysArgs).RecordExists(facilityOnesLink))
+
+        ' The same for a transaction's packaging: transaction 1 ticks inventory 5, transaction 2 unticks its link's key.
+        Dim packaging As New TransPackagingMaterialInventory(_app.SysArgs)
+        result = packaging.SaveCheckedListData(Nothing, "TransHeader", 1, New Object() {5}, New Object() {}, Nothing)
+        Assert.True(result.Result = IMethodResult.MethodResultStatus.Success, result.ErrorMessage & result.ToValidationString())
+        Dim transOnesLink As New TransPackagingMaterialInventory.FilterArguments
+        transOnesLink.TransHeaderId("=") = 1
+        transOnesLink.PackagingMaterialInventoryId("=") = 5
+        Assert.True(New TransPackagingMaterialInventory(_app.SysArgs).RecordExists(transOnesLink))
+        result = New TransPackagingMaterialInventory(_app.SysArgs).SaveCheckedListData(Nothing, "TransHeader", 2, New Object() {}, New Object() {CInt(packaging.ID)}, Nothing)
+        Assert.True(result.Result = IMethodResult.MethodResultStatus.Success, result.ErrorMessage)
+        Assert.True(New TransPackagingMaterialInventory(_app.SysArgs).RecordExists(transOnesLink))
     End Sub
 
     <Fact>
@@ -184,6 +196,42 @@ Public Class DorleZaDatabaseTests
         Assert.True(removed.Result = IMethodResult.MethodResultStatus.Success, removed.ErrorMessage)
 
         Assert.Equal({2}, line.ServiceInvoiceTemplateLineProducts.Select(Function(p) p.ProductId).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub AGraderTakenOffASetupIsNoLongerAmongItsGraders()
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, _installed.Value.Result)
+        _app.SysArgs.AppUserId = 1
+        Dim setup As New TemplateGraderSetup(_app.SysArgs) With {.TemplateGraderSetupCode = "TG1", .TemplateGraderSetupName = "Line one"}
+        Dim saved As IMethodResult = setup.SaveRecord()
+        Assert.True(saved.Result = IMethodResult.MethodResultStatus.Success, saved.ErrorMessage & saved.ToValidationString())
+        Dim linkIds As Integer() = {7, 9}.Select(Function(graderId)
+                                                   Dim link As New TemplateGraderSetupToGrader(_app.SysArgs) With {.TemplateGraderSetupId = CInt(setup.ID), .GraderId = graderId}
+                                                   Dim linkSaved As IMethodResult = link.SaveRecord()
+                                                   Assert.True(linkSaved.Result = IMethodResult.MethodResultStatus.Success, linkSaved.ErrorMessage & linkSaved.ToValidationString())
+                                                   Return CInt(link.ID)
+                                               End Function).ToArray()
+        Dim removed As IMethodResult = New TemplateGraderSetupToGrader(_app.SysArgs).DeleteRecord(linkIds(0))
+        Assert.True(removed.Result = IMethodResult.MethodResultStatus.Success, removed.ErrorMessage)
+
+        Assert.Equal({9}, setup.GraderIds.ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub AThroughputRateNeedsItsTypeAndVarietyButTakesTheNotApplicableGrade()
+        Dim componentRate As New ThroughputTypeComponentRate(_app.SysArgs) With {.ThroughputComponentId = 1, .VarietyId = 1, .GradeId = -1, .ChargeRate = 2.5D}
+        Assert.Equal({ThroughputTypeComponentRate.DISPLAY_FIELDNAME}, componentRate.ValidateRecord().Select(Function(e) e.FieldName).ToArray())
+        Dim chargeRate As New ThroughputChargeRate(_app.SysArgs) With {.ThroughputTypeId = 1, .GradeId = -1}
+        Assert.Equal({"VarietyId"}, chargeRate.ValidateRecord().Select(Function(e) e.FieldName).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub APalletCardPrinterSavedTwiceForAUserAndFormatKeepsOneRecordWithTheLatestPrinter()
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, _installed.Value.Result)
+        _app.SysArgs.AppUserId = 1
+        UserPalletCardPrinter.SavePrinterForCurrentUser(_app.SysArgs, Nothing, 1, 7, 3)
+        UserPalletCardPrinter.SavePrinterForCurrentUser(_app.SysArgs, Nothing, 1, 7, 4)
+        Assert.Equal(4, UserPalletCardPrinter.FetchCurrentUserSavedPrinterId(_app.SysArgs, Nothing, 1, 7))
     End Sub
 
 End Class

@@ -179,6 +179,23 @@ Public Class GardeLinWebApiExportTests
     End Sub
 
     <Fact>
+    Public Sub DispatchExportSendsTheCustomOrderNumberAsBookingReferenceWhenTheSettingIsOn()
+        Dim despatchId = DorleZaExamples.WebApi.ExampleDespatch(_sysArgs, _site.ExampleData, "PH1")
+        _sysArgs.Db.ExecuteNonQuery(_sysArgs.Db.GetSqlStringCommand(
+            $"UPDATE [Order] SET CustomOrderNumber = 'CO-77', BookingRefNo = 'BK-11' WHERE OrderID = (SELECT OrderID FROM Despatch WHERE DespatchID = {despatchId})"))
+        Registry.AppReg(_sysArgs).SendCustomOrderNumberAsBookingRef = True
+        Dim result As IMethodResult
+        Try
+            result = New DispatchWebApiExport(_sysArgs).ExportDispatchData(despatchId, CInt(_site.Connection.ID))
+        Finally
+            Registry.AppReg(_sysArgs).SendCustomOrderNumberAsBookingRef = False
+        End Try
+
+        Assert.True(result.Result = IMethodResult.MethodResultStatus.Success, result.ErrorMessage)
+        Assert.Equal("CO-77", CStr(_site.Posted("dispatch/dispatch").Single().Single()("BookingRefNumber")))
+    End Sub
+
+    <Fact>
     Public Sub DispatchExportFailsWhenTheApiDoesNotAnswer()
         Dim despatchId = DorleZaExamples.WebApi.ExampleDespatch(_sysArgs, _site.ExampleData, "PH1")
         Dim probe As New TcpListener(IPAddress.Loopback, 0)

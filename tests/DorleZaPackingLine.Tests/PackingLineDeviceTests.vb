@@ -107,6 +107,30 @@ Public Class PackingLineDeviceTests
     End Sub
 
     <Fact>
+    Public Sub AScaleOnTheNetworkReportsTheWeightItSendsAndTheListeningEndsWhenItHangsUp()
+        Dim scaleEnd As New TcpListener(IPAddress.Loopback, 0)
+        scaleEnd.Start()
+        Dim scale As New HardwarePeripheral(_sysArgs.Value)
+        scale.AddNew()
+        scale.HardwareCommsMethodId = 1
+        scale.HardwareDataFormatId = 7
+        scale.IpAddress = "127.0.0.1"
+        scale.Port = CType(scaleEnd.LocalEndpoint, IPEndPoint).Port
+        Dim weights As New List(Of Double)
+        Using handler = scale.GetHandlerInstance()
+            AddHandler handler.InputConsumed, Sub(r) If r.Valid Then weights.Add(r.Weight)
+            Dim listening = Tasks.Task.Run(Sub() handler.StartListening())
+            Using connection = scaleEnd.AcceptTcpClient()
+                Dim frame = Encoding.ASCII.GetBytes("ST,+00012.5kg" & vbCrLf)
+                connection.GetStream().Write(frame, 0, frame.Length)
+            End Using
+            Assert.True(listening.Wait(5000), "the listening goes on after the scale hung up")
+        End Using
+        scaleEnd.Stop()
+        Assert.Equal({12.5}, weights)
+    End Sub
+
+    <Fact>
     Public Sub AScaleOnASerialPortReportsTheWeightOfTheFrameItSends()
         Dim folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
         Dim port = Path.Combine(folder, "scale"), scaleEnd = Path.Combine(folder, "scale-in")

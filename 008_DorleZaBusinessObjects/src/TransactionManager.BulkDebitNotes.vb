@@ -7,8 +7,7 @@ Imports Torvovia.Core.CoreExtensions
 
 Partial Public Class TransactionManager
 	Private debitLineQuantities As Dictionary(Of Integer, Integer)
-	Private debitLineBinIds As List(Of Integer)
-	Private debitLineBinKeys As HashSet(Of Tuple(Of Integer, Integer))
+	Private debitLineBinIds As HashSet(Of Tuple(Of Integer, Integer))
 
 
 	''' <summary>
@@ -30,8 +29,7 @@ Partial Public Class TransactionManager
 			' These shared fields are rebuilt on every call, so counts from an earlier transaction
 			' never carry over. Two calls on the same instance at once would share them.
 			debitLineQuantities = New Dictionary(Of Integer, Integer)()
-			debitLineBinIds = New List(Of Integer)()
-			debitLineBinKeys = New HashSet(Of Tuple(Of Integer, Integer))()
+			debitLineBinIds = New HashSet(Of Tuple(Of Integer, Integer))()
 
 			For Each pall In .TransPallet
 				pall.TransHeaderId = .ID
@@ -115,10 +113,9 @@ Partial Public Class TransactionManager
 			' Once a pallet with pallet-level counting is recorded for a line, later packs of that
 			' line on that pallet add nothing. For example, 3 packs on one such pallet count as 1.
 			If .OrderLine.Product.HandlingUnit.CountUnitsAtPalletLevel Then
-				If Not debitLineBinKeys.Add(New Tuple(Of Integer, Integer)(debitNoteLine.ID, transPack.PalletId)) Then
+				If Not debitLineBinIds.Add(New Tuple(Of Integer, Integer)(debitNoteLine.ID, transPack.PalletId)) Then
 					Return True
 				End If
-				debitLineBinIds.Add(transPack.PalletId)
 			End If
 			If debitLineQuantities.ContainsKey(debitNoteLine.ID) Then
 				debitLineQuantities(debitNoteLine.ID) += 1

@@ -325,15 +325,17 @@ Public Class vw_PurchaseOrderGroupsData
 
                             Dim aggregateDataRows = (From x As DataRow In invoiceTable Where CType(x("IsProduct"), Boolean) = True AndAlso x.NzDec("SalesTotal") <> 0)
 
+                            Dim productSalesTotal = (From dr As DataRow In aggregateDataRows Select dr.NzDec("SalesTotal")).Sum
+
                             'Current Profit Percentage
 
-                            If (From dr As DataRow In aggregateDataRows Select dr.NzDec("SalesTotal")).Sum <> 0 Then
+                            If productSalesTotal <> 0 Then
                                 ' Both percentages are fractions, not percentages, and use only
                                 ' product lines with non-zero sales, while the totals above
                                 ' include sundries. Example: product sales of 200 and 150 with GST
                                 ' of 20 and 15 give (180 + 135) / 350 = 0.9, not 90.
-                                row("CurrentProfitPercentage") = (From dr As DataRow In aggregateDataRows Select dr.NzDec("SalesTotal") - dr.NzDec("TotalGST")).Sum / (From dr As DataRow In aggregateDataRows Select dr.NzDec("SalesTotal")).Sum
-                                row("ProjectedProfitPercentage") = (From dr As DataRow In aggregateDataRows Select dr.NzDec("Profit")).Sum / (From dr As DataRow In aggregateDataRows Select dr.NzDec("SalesTotal")).Sum
+                                row("CurrentProfitPercentage") = (From dr As DataRow In aggregateDataRows Select dr.NzDec("SalesTotal") - dr.NzDec("TotalGST")).Sum / productSalesTotal
+                                row("ProjectedProfitPercentage") = (From dr As DataRow In aggregateDataRows Select dr.NzDec("Profit")).Sum / productSalesTotal
                             Else
                                 row("CurrentProfitPercentage") = 0
                                 row("ProjectedProfitPercentage") = 0

@@ -331,11 +331,11 @@ Public Class vw_RunPackoutReport
         Dim sqlGroupBy As String
         'Create a where statement and order by from the ArrayLists (to be passed to the stored procedure)
         Dim sqlwhere As String = Data.CreateWhereFromArrayList(filterArgs)
-        ' Only PackedWeight is summed here. No Packout, TCEs, handling unit, product or pallet
+        ' Only PackedWeight and PackedQuantity are summed here. No Packout, TCEs, handling unit, product or pallet
         ' columns are returned. Lines of the same run, grade, size, FruitPerPack and MMCount
         ' but with different products therefore merge into one row. Every column selected here
-        ' apart from the SUM must also appear in sqlGroupBy below.
-        Dim selectCmd As String = "SELECT  " & FieldNames.PackrunId & ", " & FieldNames.PackrunCode & ", " & FieldNames.PackrunTypeDescription & ", " & FieldNames.StartDateTime & ", " & FieldNames.EndDateTime & ", " & FieldNames.FacilityCode & ", " & FieldNames.FacilityDescription & ", " & FieldNames.PlantingCode & ", " & FieldNames.BatchCode & ", " & FieldNames.SupplierModuleCode & ", " & FieldNames.SupplierCode & ", " & FieldNames.SupplierDescription & ", " & FieldNames.GradeCode & ", " & FieldNames.GradeDescription & ", " & FieldNames.ProductSizeCode & ", " & FieldNames.ProductSizeDescription & ", " & FieldNames.FruitPerPack & ", " & FieldNames.MmCount & ", " & FieldNames.Marketable & ", " & FieldNames.IsRegrade & ", SUM(" & FieldNames.PackedWeight & ") AS " & FieldNames.PackedWeight & ", " & FieldNames.TotalPackedQuantity & ", " & FieldNames.TotalPackedWeight & " FROM dbo.vw_RunPackoutReport"
+        ' apart from the SUMs must also appear in sqlGroupBy below.
+        Dim selectCmd As String = "SELECT  " & FieldNames.PackrunId & ", " & FieldNames.PackrunCode & ", " & FieldNames.PackrunTypeDescription & ", " & FieldNames.StartDateTime & ", " & FieldNames.EndDateTime & ", " & FieldNames.FacilityCode & ", " & FieldNames.FacilityDescription & ", " & FieldNames.PlantingCode & ", " & FieldNames.BatchCode & ", " & FieldNames.SupplierModuleCode & ", " & FieldNames.SupplierCode & ", " & FieldNames.SupplierDescription & ", " & FieldNames.GradeCode & ", " & FieldNames.GradeDescription & ", " & FieldNames.ProductSizeCode & ", " & FieldNames.ProductSizeDescription & ", " & FieldNames.FruitPerPack & ", " & FieldNames.MmCount & ", " & FieldNames.Marketable & ", " & FieldNames.IsRegrade & ", SUM(" & FieldNames.PackedWeight & ") AS " & FieldNames.PackedWeight & ", SUM(" & FieldNames.PackedQuantity & ") AS " & FieldNames.PackedQuantity & ", " & FieldNames.TotalPackedQuantity & ", " & FieldNames.TotalPackedWeight & " FROM dbo.vw_RunPackoutReport"
 
         ' sqlGroupBy has no initial value and is assigned only here, before it is used. Its
         ' list has to match the non-aggregated columns of the SELECT above exactly.

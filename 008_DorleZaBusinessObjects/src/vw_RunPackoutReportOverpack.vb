@@ -950,10 +950,9 @@ Public Class vw_RunPackoutReportOverpack
                     row("TotalTCEs") = TcEsSum
                     ' Packout is the row's share of its run's packed weight, as a fraction, not a
                     ' percentage. Example: weights 30, 50 and 20 in one run sum to 100 and give
-                    ' Packout 0.3, 0.5 and 0.2. A run whose weights sum to zero makes Decimal
-                    ' division throw DivideByZeroException, which ends the whole call through the
-                    ' Catch below.
-                    row("Packout") = row.NzDec("PackedWeight") / PackedWeightSum
+                    ' Packout 0.3, 0.5 and 0.2. A run whose weights sum to zero gets Packout 0
+                    ' on every row.
+                    row("Packout") = If(PackedWeightSum = 0D, 0D, row.NzDec("PackedWeight") / PackedWeightSum)
                 Next
             Next
             ' Clone copies the columns but no rows, so an empty query result still returns a table
@@ -975,9 +974,9 @@ Public Class vw_RunPackoutReportOverpack
                         tbl.Rows.Add(row.ItemArray)
                     Next
                 Else
-                    '--- Adding rows which is overrun, summed per grade ..
-                    For Each row In oRowGrp.GroupBy(Function(y) y("GradeCode"))
-                        ' Only PackedWeight and TCEs are summed here. PackedQuantity and Count
+                    '--- Adding rows which is overrun, summed per run and grade ..
+                    For Each row In oRowGrp.GroupBy(Function(y) New With {Key .PackrunId = y("PackrunId"), Key .GradeCode = y("GradeCode")})
+                        ' Only PackedWeight, TCEs and Packout are summed here. PackedQuantity and Count
                         ' were already zeroed for overrun rows, so the kept first row needs no
                         ' change to them. The sum is written into the first source row of oDt
                         ' before its ItemArray is copied, so oDt itself is changed. Example: two
@@ -987,6 +986,7 @@ Public Class vw_RunPackoutReportOverpack
                         ' "Tces" finds the TCEs column because DataTable column lookup by name
                         ' falls back to a case-insensitive match when there is no exact one.
                         row(0).Item("TCEs") = row.Sum(Function(z) CDec(z("Tces")))
+                        row(0).Item("Packout") = row.Sum(Function(z) z.NzDec("Packout"))
                         tbl.Rows.Add(row(0).ItemArray)
                     Next
                 End If

@@ -104,20 +104,30 @@ Imports Torvovia.Core
     Dim SQLstring As String = "SELECT  PackrunId, StartDateTime, EndDateTime, FacilityCode, FacilityDescription, PackrunTypeDescription, RequiresInwardsWeights, Units, TippedWeight, ProductCode, ProductDescription, PalletNumber, ProductSizeDescription, HandlingUnitDescription, InwardsReceiptNumber, ExternalLoadNumber, PackCount, ProduceId FROM dbo.vw_RunPackoutTippedByPallet"
 
     REM Reset the table name associated with the filter criteria.
+    Dim originalTableNames As New List(Of String)
     For Each fp In filterArgs.FilterParameters
-      ' This changes the caller's filterArgs and leaves it changed. Reusing the same object for
-      ' ListAsDataTable afterwards would still point its parameters at the pallet view. Every
-      ' parameter must be a FilterParameter, or CType throws InvalidCastException.
+      ' This changes the caller's filterArgs for the duration of this call; the original table
+      ' names are put back before returning. Every parameter must be a FilterParameter, or
+      ' CType throws InvalidCastException.
+      originalTableNames.Add(CType(fp, FilterParameter).TableName)
       CType(fp, FilterParameter).TableName = "vw_RunPackoutTippedByPallet"
     Next
 
-    ' The WHERE clause is built only after the table names are reset, so that its column
-    ' references point at the pallet view named in the FROM clause.
-    WhereClause = CreateWhereFromArrayList(filterArgs)
+    Try
+      ' The WHERE clause is built only after the table names are reset, so that its column
+      ' references point at the pallet view named in the FROM clause.
+      WhereClause = CreateWhereFromArrayList(filterArgs)
 
-    Using cmd As System.Data.Common.DbCommand = CreateCommand(mSysArgs, mdbTransaction, filterArgs, SQLstring, WhereClause, OrderByColumn, OrderByDirection)
-      Return ExecuteDataTable(mSysArgs, mdbTransaction, cmd)
-    End Using
+      Using cmd As System.Data.Common.DbCommand = CreateCommand(mSysArgs, mdbTransaction, filterArgs, SQLstring, WhereClause, OrderByColumn, OrderByDirection)
+        Return ExecuteDataTable(mSysArgs, mdbTransaction, cmd)
+      End Using
+    Finally
+      Dim i As Integer = 0
+      For Each fp In filterArgs.FilterParameters
+        CType(fp, FilterParameter).TableName = originalTableNames(i)
+        i += 1
+      Next
+    End Try
 
   End Function
 

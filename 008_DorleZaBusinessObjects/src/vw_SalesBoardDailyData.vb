@@ -607,7 +607,7 @@ Public Function ListAsDataTableForSalesBoard(filterArgs As FilterArguments, from
   ' filters or from the despatch source facility, not from this clause.
   Dim AllocatedDespatchedCommittedWher As String = If(sCodes <> "", "Facility.FacilityId IN (" & sCodes & ") AND ", "")
 
-  ' toDate is an exclusive bound in cte_Allocated but the upper end of an inclusive BETWEEN in
+  ' toDate is an exclusive bound in cte_Allocated and in
   ' the Despatched branch.
   Dim toDate As String = Format(toDespatchDate.StartOfDay.AddDays(1), "yyyy-MM-dd")
   Dim fromDate As String = Format(DespatchDateFrom, "yyyy-MM-dd")
@@ -725,7 +725,7 @@ Public Function ListAsDataTableForSalesBoard(filterArgs As FilterArguments, from
                 INNER JOIN PalletIndicatorType ON PalletIndicatorType.PalletIndicatorTypeId = PalletIndicator.PalletIndicatorTypeId
                 WHERE PalletIndicatorType.IncludeInSalesBoard = 1
             )
-        ", whereTodaysNOTDespatched_Instore & Productclause, toDate, fromDate, Productclause, whereTodaysNOTCommitted)
+        ", whereTodaysNOTDespatched_Instore & Productclause, toDate, fromDate, If(sCodes <> "", " AND Despatch_2.SourceFacilityId IN (" & sCodes & ")", "") & Productclause, whereTodaysNOTCommitted)
 
   ' Five UNION ALL branches with SortField 1 Packed, 2 Instore, 3 Allocated, 4 Despatched and 5
   ' Committed. UNION matches columns by position, and AddAvailable reads them by index, so every
@@ -1161,7 +1161,7 @@ Public Function ListAsDataTableForSalesBoard(filterArgs As FilterArguments, from
                 LEFT OUTER JOIN cte_PalletIndicators ON cte_PalletIndicators.PalletId = Pack_1.PalletId
             WHERE
                 (
-	            cte_MostRecentDespatch.DespatchDate BETWEEN '{8}' AND '{9}'
+	            cte_MostRecentDespatch.DespatchDate >= '{8}' AND cte_MostRecentDespatch.DespatchDate < '{9}'
                 {10}  {11} {12}
             )
             GROUP BY

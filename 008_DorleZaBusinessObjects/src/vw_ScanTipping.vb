@@ -61,9 +61,9 @@ Public Class vw_ScanTipping
                 & " dbo.vw_ScanTipping.TippedPackrunId," _
                 & " dbo.vw_ScanTipping.ProductDescription," _
                 & " dbo.vw_ScanTipping.PalletTypeDescription," _
-                & " dbo.vw_ScanTipping.PalletStatusDescription," _
                 & " dbo.vw_ScanTipping.Weight," _
-                & " dbo.vw_ScanTipping.PackStatusID" _
+                & " dbo.vw_ScanTipping.PackStatusID," _
+                & " dbo.vw_ScanTipping.PalletStatusDescription" _
                 & " FROM dbo.vw_ScanTipping"
         ' The filter arguments are passed both here and to CreateCommand, so the WHERE text and
         ' the command come from the same set.

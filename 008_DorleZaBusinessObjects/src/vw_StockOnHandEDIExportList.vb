@@ -337,7 +337,7 @@ Public Class vw_StockOnHandEDIExportList
                 ' and product has several indicators of one type, a later row in newDt overwrites
                 ' an earlier one, so the result holds the last.
                 For Each lne As DataRow In dt.Rows
-                    If lne.NzInt("PackrunCode") = r.NzInt("PackrunCode") AndAlso lne.NzInt("ProductId") = r.NzInt("ProductID") Then
+                    If lne.NzStr("PackrunCode") = r.NzStr("PackrunCode") AndAlso lne.NzInt("ProductId") = r.NzInt("ProductID") Then
                         lne("_" & r.NzStr("PalletIndicatorTypeCode")) = r.NzStr("PalletIndicatorCode")
                         lne(r.NzStr("PalletIndicatorTypeCode") & "Id") = r.NzStr("PalletIndicatorId")
                     End If
@@ -478,7 +478,7 @@ Public Class vw_StockOnHandEDIExportList
                 ' Every stock row with the same run and product gets this indicator. With several
                 ' indicators of one type for a run and product, the later row in newDt wins.
                 For Each lne As DataRow In dt.Rows
-                    If lne.NzInt("PackrunCode") = r.NzInt("PackrunCode") AndAlso lne.NzInt("ProductId") = r.NzInt("ProductID") Then
+                    If lne.NzStr("PackrunCode") = r.NzStr("PackrunCode") AndAlso lne.NzInt("ProductId") = r.NzInt("ProductID") Then
                         lne(r.NzStr("PalletIndicatorTypeCode")) = r.NzStr("PalletIndicatorCode")
                         lne(r.NzStr("PalletIndicatorTypeCode") & "Id") = r.NzStr("PalletIndicatorId")
                     End If

@@ -382,6 +382,8 @@ Public Class vw_SupplierProductPricing
         Dim sqlWhere As String = Torvovia.Core.Data.CreateWhereFromArrayList(filterArgs)
 
         Dim pricingPeriodFilterParam As IFilterParameter
+        Dim originalParams As List(Of IFilterParameter) = filterArgs.FilterParameters.ToList()
+        Dim originalTableNames As List(Of String) = originalParams.Select(Function(p) p.TableName).ToList()
 
         Try
 
@@ -398,8 +400,8 @@ Public Class vw_SupplierProductPricing
             ' The pricing period filter is taken out so that the backup query covers every
             ' period. The parameter is kept so its value can be stamped on the rows at the
             ' end. If filterArgs has no PricingPeriodId parameter, First throws and the whole
-            ' call fails. This removal changes the caller's own filterArgs object, so after
-            ' the call it no longer holds the period filter.
+            ' call fails. This removal changes the caller's own filterArgs object until the
+            ' call ends, when the original parameters are put back.
             filterArgs.FilterParameters.Remove(pricingPeriodFilterParam)
 
             If dt.Rows.Count > 0 Then
@@ -416,7 +418,7 @@ Public Class vw_SupplierProductPricing
 
             ' This must run after CustomKeys is set, so the new key filter is redirected too.
             ' For example, "vw_SupplierProductPricing" becomes "vw_SupplierProductPricingAll".
-            ' The rename stays on the caller's filterArgs after the call returns.
+            ' The original table names are put back on the caller's filterArgs when the call ends.
             For Each fp As IFilterParameter In filterArgs.FilterParameters
                 fp.TableName = fp.TableName & "All"
             Next
@@ -441,6 +443,12 @@ Public Class vw_SupplierProductPricing
             ' Every failure reaches the caller as a plain System.Exception that carries only
             ' the original message, including a missing period filter or a failed cast.
             Throw New System.Exception(ex.Message)
+        Finally
+            filterArgs.FilterParameters.Clear()
+            For i As Integer = 0 To originalParams.Count - 1
+                originalParams(i).TableName = originalTableNames(i)
+                filterArgs.FilterParameters.Add(originalParams(i))
+            Next
         End Try
 
     End Function

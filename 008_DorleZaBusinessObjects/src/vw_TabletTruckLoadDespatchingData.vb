@@ -211,10 +211,10 @@ Public Class vw_TabletTruckLoadDespatchingData
         <DisplayName("False"), RadPropertyKey(TABLE_NAME, "TruckLoadId")>
         Public Property TruckLoadId(Optional ByVal arithOperator As String = "=") As Integer
             Get
-                ' This getter falls back to 0 when no filter is set, while the other integer
-                ' getters fall back to NULL_INTEGER. Code that tests for an unset TruckLoadId must
-                ' compare with 0.
-                Return GetFilterValue(Of Integer)(TABLE_NAME, "TruckLoadId", 0)
+                ' This getter falls back to NULL_INTEGER when no filter is set, like the other
+                ' integer getters. Code that tests for an unset TruckLoadId must compare with
+                ' NULL_INTEGER.
+                Return GetFilterValue(Of Integer)(TABLE_NAME, "TruckLoadId", NULL_INTEGER)
             End Get
 
             Set(ByVal value As Integer)

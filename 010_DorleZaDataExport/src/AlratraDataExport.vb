@@ -94,11 +94,16 @@ Public Class AlratraDataExport
             Dim contents As String = BusinessObjects.Util.DeCompressBytesToString(bytes)
             ' The compressed file bytes are sent. On failure, res carries the service's
             ' message, which becomes the thrown exception's text.
-            Dim success As Boolean = uploadClient.UpdatePackhouseData(AppRegistry.AlratraUserName, AppRegistry.AlratraPassword, FileName, bytes, res)
+            Try
+                Dim success As Boolean = uploadClient.UpdatePackhouseData(AppRegistry.AlratraUserName, AppRegistry.AlratraPassword, FileName, bytes, res)
 
-            If Not success Then
-                Throw New ApplicationException(res)
-            End If
+                If Not success Then
+                    Throw New ApplicationException(res)
+                End If
+            Catch
+                uploadClient.Abort()
+                Throw
+            End Try
 
             uploadClient.Close()
             Return result

@@ -81,8 +81,8 @@ Public Class AsbBankingExport
         Dim tempPartyAccount As String = ""
         Dim tempOriginatorName As String = ""
         If _paymentLines.Rows.Count > 0 Then
-            tempPartyAccount = CStr(_paymentLines.AsEnumerable.ElementAtOrDefault(0)("Bank")) & CStr(_paymentLines.AsEnumerable.ElementAtOrDefault(0)("Branch")) & CStr(_paymentLines.AsEnumerable.ElementAtOrDefault(0)("AccountNo")) & CStr(_paymentLines.AsEnumerable.ElementAtOrDefault(0)("Suffix"))
-            tempOriginatorName = _paymentLines.AsEnumerable.ElementAtOrDefault(0)("BankAccountName")
+            tempPartyAccount = CStr(row("Bank")) & CStr(row("Branch")) & CStr(row("AccountNo")) & CStr(row("Suffix"))
+            tempOriginatorName = row("BankAccountName")
             ' The first field is capped at 20 characters.
             If tempOriginatorName.Length > 20 Then
                 tempOriginatorName = tempOriginatorName.Substring(0, 20)

@@ -136,7 +136,7 @@ Public MustInherit Class BaseCustomFileExport
         If mapping.Field.CustomFileFormatMappingExportFieldId = -1 AndAlso
             mapping.Field.CustomFileFormatMappingFormatTypeId = 1 Then
             'text entry line
-            Return String.Concat(""""c, mapping.Field.FreeTextValue, """"c)
+            Return String.Concat(""""c, If(mapping.Field.FreeTextValue, String.Empty).Replace("""", """"""), """"c)
         End If
         Dim invoiceField = String.Empty
         ' The mapping's ColumnName is tried first because GetViewDataTable passes it with the
@@ -160,7 +160,7 @@ Public MustInherit Class BaseCustomFileExport
         value = CStr(FormatColumnValue(mapping.Field, invoiceField, value, t))
         ' Values reaching here are written inside double quotes, whatever the column type.
         If value.GetType Is GetType(String) Then
-            value = String.Concat(""""c, value, """"c)
+            value = String.Concat(""""c, value.Replace("""", """"""), """"c)
         End If
 
         Return value
@@ -169,7 +169,7 @@ Public MustInherit Class BaseCustomFileExport
     Protected Function CreateExcelFile(dt As DataTable) As IMethodResult Implements ICustomFileExport.CreateExcelFile
         Try
             Me.FileStream = New MemoryStream
-            Dim xlFile As SpreadsheetDocument = SpreadsheetDocument.Create(Me.FileStream, SpreadsheetDocumentType.Workbook)
+            Using xlFile As SpreadsheetDocument = SpreadsheetDocument.Create(Me.FileStream, SpreadsheetDocumentType.Workbook)
             Dim sheetData As SheetData = New SheetData()
 
             ' The parent's rows come first, then each child format's rows, all on one sheet;
@@ -257,8 +257,9 @@ Public MustInherit Class BaseCustomFileExport
             xlSheets.Append(xlSheet)
 
             worksheetPart.Workbook.Save()
-            Me.FileStream.Seek(0, SeekOrigin.Begin)
             xlFile.Close()
+            Me.FileStream.Seek(0, SeekOrigin.Begin)
+            End Using
 
             Return New MethodResult(IMethodResult.MethodResultStatus.Pass)
         Catch ex As Exception

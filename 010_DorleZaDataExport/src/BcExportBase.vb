@@ -57,7 +57,7 @@ Public Class BcExportBase
             Dim responseString As New StringBuilder()
             ' A trailing slash on the base URL is trimmed to avoid a double slash, e.g. "base/"
             ' with route "r" and company "X" gives "base/companies(name ='X')/r".
-            responseString.Append(_apiUrl.TrimEnd("/"c)).Append($"/companies(name ='{companyName}')/{apiRoute}")
+            responseString.Append(_apiUrl.TrimEnd("/"c)).Append($"/companies(name ='{Uri.EscapeDataString(companyName.Replace("'", "''"))}')/{apiRoute}")
             Return responseString.ToString()
         End Get
     End Property
@@ -70,13 +70,13 @@ Public Class BcExportBase
     Protected Function Post(json As String, apiRoute As String, Optional companyName As String = "") As IMethodResult
 
         Try
-            Dim apiClient = Client()
-            Dim postData As New StringContent(json)
+            Using apiClient = Client()
+            Using postData As New StringContent(json)
             postData.Headers.ContentType = Headers.MediaTypeHeaderValue.Parse("application/json")
             Dim requestUrl = Me.Url(apiRoute, companyName)
             ' The request runs on the thread pool and the call blocks on Result, so Post stays
             ' synchronous for its callers.
-            Dim result = System.Threading.Tasks.Task.Run(Function() apiClient.PostAsync(requestUrl, postData)).Result
+            Using result = System.Threading.Tasks.Task.Run(Function() apiClient.PostAsync(requestUrl, postData)).Result
 
             If Not result.IsSuccessStatusCode Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Failed, WebApiCommunicationHelper.GetResponseErrorMessage(result))
@@ -89,6 +89,9 @@ Public Class BcExportBase
             If errors IsNot Nothing AndAlso errors.Count > 0 Then
                 Return New MethodResult(IMethodResult.MethodResultStatus.Failed, String.Join(vbCrLf, errors))
             End If
+            End Using
+            End Using
+            End Using
         Catch ex As Exception
             Return New MethodResult(IMethodResult.MethodResultStatus.Failed, ex)
         End Try

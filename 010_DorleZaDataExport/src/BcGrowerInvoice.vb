@@ -114,7 +114,10 @@ Public Class BcGrowerInvoice
 				exportFailures.Add(String.Format("{0} - {1}", growerInvPayload.documentNumber, postResult.ErrorMessage))
 			Else
 				'set the payment status to exported
-				SetGrowerInvoicesExported({headerRow.NzInt("PaymentInvoiceId")}.ToList)
+				Dim exportedResult As Torvovia.Interfaces.IMethodResult = SetGrowerInvoicesExported({headerRow.NzInt("PaymentInvoiceId")}.ToList)
+				If Not exportedResult.IsSuccessful Then
+					exportFailures.Add(String.Format("{0} - {1}", growerInvPayload.documentNumber, exportedResult.ErrorMessage))
+				End If
 			End If
 
 		Next

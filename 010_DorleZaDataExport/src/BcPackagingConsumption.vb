@@ -60,7 +60,7 @@ Public Class BcPackagingConsumption
         LoadPackagingLineDetails(packrunIds)
 
         'group packaging consumption to packaging material
-        For Each par In dt.AsEnumerable.GroupBy(Function(row) New With {.Id = row.NzInt("PackagingMaterialId")})
+        For Each par In dt.AsEnumerable.GroupBy(Function(row) New With {Key .Id = row.NzInt("PackagingMaterialId")})
 
             ' Numbering restarts for each material and runs on across both transaction types,
             ' because it is passed ByRef.
@@ -199,7 +199,7 @@ Public Class BcPackagingConsumption
 
         ' One line per facility and posting day. Bin and batch are taken from the group's first
         ' row only.
-        For Each ig In dt.AsEnumerable.GroupBy(Function(row) New With {.facilityCode = row.Item("FacilityCode").ToString, .postDate = row.NzDate("PostingDate").Value.ToString("yyyy-MM-dd")})
+        For Each ig In dt.AsEnumerable.GroupBy(Function(row) New With {Key .facilityCode = row.Item("FacilityCode").ToString, Key .postDate = row.NzDate("PostingDate").Value.ToString("yyyy-MM-dd")})
             Dim line As New PackagingConsumptionPayloadLine
 
             Dim newDt = ig.CopyToDataTable

@@ -14,6 +14,7 @@ Public Class BcProductInventory
     Inherits BcExportBase
     Private _facilityIds As List(Of Integer)
     Private _lineCount As Integer = 1
+    Private _documentNumber As String
 
     Public Sub New(sysArgs As ISystemArguments, invoiceData As DataTable, token As String, apiUrl As String, companyName As String)
         MyBase.New(sysArgs, invoiceData, token, apiUrl, companyName)
@@ -70,9 +71,9 @@ Public Class BcProductInventory
     Private Function InventoryPayloadLines() As List(Of ProductInventoryPayloadLine)
         Dim jsonJournalLines As New List(Of ProductInventoryPayloadLine)
         ' One posting date is used for every line in the call. The document number reads the clock
-        ' for each line at minute precision, so lines built across a minute boundary get different
-        ' numbers.
+        ' once at minute precision, so every debit and credit line shares the same number.
         Dim postingDateString As String = Now.ToString("yyyy-MM-dd")
+        _documentNumber = Now.ToString("yyMMddHHmm")
         For Each dr As DataRow In _invoiceData.AsEnumerable
             Dim lineObj As New ProductInventoryPayloadLine With {
                 .lineNumber = $"{_lineCount}0000",
@@ -83,7 +84,7 @@ Public Class BcProductInventory
                 .recurringMethod = "RV Reversing Variable",
                 .recurringFrequency = "1W",
                 .amount = dr("amount"),
-                .documentNumber = Now.ToString("yyMMddHHmm"),
+                .documentNumber = _documentNumber,
                 .externalDocumentNumber = "",
                 .comment = "",
                 .dimensions = PayloadLineDimensions(dr)}
@@ -110,7 +111,7 @@ Public Class BcProductInventory
                 .recurringMethod = "RV Reversing Variable",
                 .recurringFrequency = "1W",
                 .amount = CDec(dr("amount")) * -1,
-                .documentNumber = Now.ToString("yyMMddHHmm"),
+                .documentNumber = _documentNumber,
                 .externalDocumentNumber = "",
                 .comment = "",
                 .dimensions = PayloadLineDimensions(dr)}

@@ -81,7 +81,10 @@ Public Class BcSalesCredit
 			If postResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then
 				exportFailures.Add(String.Format("{0} - {1}", creditNote.documentNumber, postResult.ErrorMessage))
 			Else
-				SetSalesCreditExported(credit(0)("Id"))
+				Dim markResult As Torvovia.Interfaces.IMethodResult = SetSalesCreditExported(credit(0)("Id"))
+				If markResult.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then
+					exportFailures.Add(String.Format("{0} - {1}", creditNote.documentNumber, markResult.ErrorMessage))
+				End If
 			End If
 
 			postResult = Nothing

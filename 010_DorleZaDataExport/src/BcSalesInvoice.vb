@@ -91,7 +91,10 @@ Public Class BcSalesInvoice : Inherits BcExportBase
             If transactionResult.Result <> IMethodResult.MethodResultStatus.Success Then
                 errors.Add($"{payload.documentNumber} - {transactionResult.ErrorMessage}")
             Else
-                SetSalesInvoiceExported(CInt(singleInvoiceTable(0)("Id")))
+                Dim exportedResult As IMethodResult = SetSalesInvoiceExported(CInt(singleInvoiceTable(0)("Id")))
+                If exportedResult.Result <> IMethodResult.MethodResultStatus.Success Then
+                    errors.Add($"{payload.documentNumber} - {exportedResult.ErrorMessage}")
+                End If
             End If
         Next
 

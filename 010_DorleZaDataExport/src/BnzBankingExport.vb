@@ -252,10 +252,16 @@ Public Class BnzBankingExport
         Dim detailsError As Boolean = False
         Dim strError = String.Empty
 
+        ' The paying account (header line) and the grower's account (detail line) must both be
+        ' complete.
         If String.IsNullOrEmpty(row.NzStr("Bank")) Then detailsError = True
         If String.IsNullOrEmpty(row.NzStr("Branch")) Then detailsError = True
         If String.IsNullOrEmpty(row.NzStr("AccountNo")) Then detailsError = True
         If String.IsNullOrEmpty(row.NzStr("Suffix")) Then detailsError = True
+        If String.IsNullOrEmpty(row.NzStr("EntityBank")) Then detailsError = True
+        If String.IsNullOrEmpty(row.NzStr("EntityBranch")) Then detailsError = True
+        If String.IsNullOrEmpty(row.NzStr("EntityAccountNo")) Then detailsError = True
+        If String.IsNullOrEmpty(row.NzStr("EntitySuffix")) Then detailsError = True
 
         If detailsError Then
             strError = String.Format("Incomplete bank details for grower {0}.{1}", row.Item("SupplierDescription"), vbCrLf)
@@ -311,7 +317,7 @@ Public Class BnzBankingExport
         _exportedFileName = outputFileName
         _exportedDate = Now
 
-        If outputLines.Count = 0 Then
+        If outputLines.Count = 0 OrElse _transactionCount = 0 Then
             Throw New ApplicationException("No data to export.")
         End If
 

@@ -24,10 +24,10 @@ Public Class BusinessCentralExport
     Dim _companyName As String
     Private _token As String
     ''' <summary>
-    ''' Starts at construction time, so the first check normally finds it expired and requests a
+    ''' Starts at the earliest date, so the first check always finds it expired and requests a
     ''' token before any post.
     ''' </summary>
-    Private _tokenExpirationTime As Date = Now
+    Private _tokenExpirationTime As Date = Date.MinValue
     Private _client As HttpClient
 
     Public Sub New(sysArgs As ISystemArguments)

@@ -262,9 +262,10 @@ Public Class DespatchCustomFileExport
     Private ReadOnly Property Despatch As Despatch
         Get
             If _despatch Is Nothing Then
-                _despatch = New Despatch(SysArgs)
-                Dim myMR = _despatch.OpenRecord(DespatchId)
+                Dim myDespatch As New Despatch(SysArgs)
+                Dim myMR = myDespatch.OpenRecord(DespatchId)
                 If Not myMR.IsSuccessful Then myMR.Throw()
+                _despatch = myDespatch
             End If
             Return _despatch
         End Get
@@ -339,7 +340,8 @@ Public Class PackrunCustomFileExport
 
     Public Overrides Function GetFileName() As String
         Dim myPackrun As New Packrun(SysArgs)
-        myPackrun.OpenRecord(PackrunId)
+        Dim myMR = myPackrun.OpenRecord(PackrunId)
+        If Not myMR.IsSuccessful Then myMR.Throw()
         Return $"{myPackrun.DescriptionField}{GetFileExtension()}"
     End Function
 

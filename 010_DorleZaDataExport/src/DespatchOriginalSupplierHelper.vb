@@ -155,7 +155,7 @@ Public Class DespatchOriginalSupplierHelper
         Dim prodCode = originalRow.NzStr("ProductLineCode")
         ' Keeps the suffix from the first underscore, including it, so the new code is BatchId
         ' followed by that suffix.
-        Dim treatCode = prodCode.Substring(prodCode.IndexOf("_"))
+        Dim treatCode = If(prodCode.IndexOf("_") >= 0, prodCode.Substring(prodCode.IndexOf("_")), "")
 
         dr.ItemArray = CType(originalRow.ItemArray.Clone(), Object())
         ' Keep the prepack run's own codes before they are overwritten with the source's.

@@ -370,7 +370,7 @@ Public Class DispatchWebApiExport
         Dim filters As New vw_TransferWebApiData.FilterArguments
         filters.DespatchId("=") = ExportDispatchId
         PopulatePalletIndicators(ExportDispatchId, False)
-        Return New vw_TransferWebApiData(_sysArgs, Nothing).ListAsDataTable(filters)
+        Return New vw_TransferWebApiData(_sysArgs, _trans).ListAsDataTable(filters)
 
     End Function
 
@@ -441,9 +441,9 @@ Public Class DispatchWebApiExport
     End Sub
     Private Function CreateShipment(dispatchRow As DataRow) As ShipmentJson
         If Not Registry.AppReg(_sysArgs).UseExportFieldsOnOrder Then Return Nothing
-        ' A DBNull Voyage makes CStr throw instead of returning Nothing. Dispatches linked to a
+        ' A missing or empty Voyage sends no shipment. Dispatches linked to a
         ' request send no shipment.
-        If String.IsNullOrEmpty(CStr(dispatchRow("Voyage"))) Then Return Nothing
+        If String.IsNullOrEmpty(dispatchRow.NzStr("Voyage")) Then Return Nothing
         If dispatchRow.NzInt("GardeLinRequestId") > 0 Then Return Nothing
 
         ' ShipmentNumber uses the raw DespatchRef without any site prefix, e.g. "1234_Ship".

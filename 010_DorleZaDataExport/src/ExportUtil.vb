@@ -16,48 +16,51 @@ Public Class ExportUtil
 
             Dim sb As New StringBuilder
             ' Creates the file, or overwrites one that exists.
-            Dim writer As New System.IO.StreamWriter(filePath)
-            Dim delimeter As String = String.Empty
+            Using writer As New System.IO.StreamWriter(filePath)
+                Dim delimeter As String = String.Empty
 
-            'Inlcude Prepend String if Present
-            If Not String.IsNullOrEmpty(PrependedString) Then
-                sb.Append(PrependedString)
-                writer.WriteLine(sb)
-                sb.Remove(0, sb.Length)
-            End If
+                'Inlcude Prepend String if Present
+                If Not String.IsNullOrEmpty(PrependedString) Then
+                    sb.Append(PrependedString)
+                    writer.WriteLine(sb)
+                    sb.Remove(0, sb.Length)
+                End If
 
-            'Write out the headers.
-            If includeHeaders Then
-                For Each col As DataColumn In dt.Columns
-                    sb.Append(delimeter)
-                    sb.Append(col.ColumnName)
-                    ' The tab is set after the first column, so lines never start with a
-                    ' delimiter.
-                    delimeter = vbTab
+                'Write out the headers.
+                If includeHeaders Then
+                    For Each col As DataColumn In dt.Columns
+                        If excludeFields Is Nothing OrElse Not excludeFields.Contains(col.ColumnName) Then
+                            sb.Append(delimeter)
+                            sb.Append(col.ColumnName)
+                            ' The tab is set after the first column, so lines never start with a
+                            ' delimiter.
+                            delimeter = vbTab
+                        End If
+                    Next
+                    writer.WriteLine(sb)
+                    sb.Remove(0, sb.Length)
+                End If
+
+                'Write out the rows.
+                For Each row As DataRow In dt.Rows
+                    ' Reset for each row so the first value has no leading tab.
+                    delimeter = String.Empty
+
+                    For Each col As DataColumn In dt.Columns
+                        If excludeFields Is Nothing OrElse Not excludeFields.Contains(col.ColumnName) Then
+                            sb.Append(delimeter)
+                            sb.Append(row(col.ColumnName))
+                            delimeter = vbTab
+                        End If
+                    Next
+
+                    writer.WriteLine(sb)
+                    sb.Remove(0, sb.Length)
                 Next
-                writer.WriteLine(sb)
-                sb.Remove(0, sb.Length)
-            End If
 
-            'Write out the rows.
-            For Each row As DataRow In dt.Rows
-                ' Reset for each row so the first value has no leading tab.
-                delimeter = String.Empty
-
-                For Each col As DataColumn In dt.Columns
-                    If excludeFields Is Nothing OrElse Not excludeFields.Contains(col.ColumnName) Then
-                        sb.Append(delimeter)
-                        sb.Append(row(col.ColumnName))
-                        delimeter = vbTab
-                    End If
-                Next
-
-                writer.WriteLine(sb)
-                sb.Remove(0, sb.Length)
-            Next
-
-            writer.Flush()
-            writer.Close()
+                writer.Flush()
+                writer.Close()
+            End Using
 
         Catch ex As Exception
             Return New MethodResult(ex)
@@ -88,15 +91,15 @@ Public Class ExportUtil
                 'Add DataTable to CSV
                 For Each DataRow As DataRow In MyDataTable.Rows
                     For Each Column As DataColumn In MyDataTable.Columns
-                        ' A comma goes before every value except the first. This relies on
-                        ' strRowValue being cleared after each row.
-                        If strRowValue.Length > 0 Then
+                        ' A comma goes before every value except the first column's. strRowValue
+                        ' is cleared after each row.
+                        If Column.Ordinal > 0 Then
                             strRowValue.Append(",")
                         End If
                         Select Case Column.DataType.ToString
                             Case "System.String"
                                 strRowValue.Append(""""c)
-                                strRowValue.Append(DataRowValueToString(DataRow, Column.ColumnName))
+                                strRowValue.Append(DataRowValueToString(DataRow, Column.ColumnName).Replace("""", """"""))
                                 strRowValue.Append(""""c)
                             Case Else
                                 strRowValue.Append(DataRowValueToString(DataRow, Column.ColumnName))

@@ -191,9 +191,10 @@ Public Class GardeLinMasterDataExport
         Dim fsWebSvc = Registry.AppReg(_sysArgs).GardeLinWebService
         Dim httpBase = HttpHelper.GetHttpBaseByAddress(fsWebSvc, True)
 
+        Dim webSvcClient As GardeLinDataSync.GardeLinDataSyncClient = Nothing
         Try
 
-            Dim webSvcClient = New GardeLinDataSync.GardeLinDataSyncClient(httpBase, New ServiceModel.EndpointAddress(fsWebSvc))
+            webSvcClient = New GardeLinDataSync.GardeLinDataSyncClient(httpBase, New ServiceModel.EndpointAddress(fsWebSvc))
 
             ' If import fail, return error text
             If webSvcClient.ImportMasterData(Me.MasterDataSet, errMessage) = False Then
@@ -206,6 +207,14 @@ Public Class GardeLinMasterDataExport
         Catch exp As Exception
             ' Transport or client errors land here and are reported through ExportError.
             Return New MethodResult(IMethodResult.MethodResultStatus.FailWithException, exp.Message)
+        Finally
+            If webSvcClient IsNot Nothing Then
+                Try
+                    webSvcClient.Close()
+                Catch
+                    webSvcClient.Abort()
+                End Try
+            End If
         End Try
     End Function
 

@@ -14,14 +14,14 @@ Public Class GrowerReturnExportPaymentsPlus
 
     Public Function ExportGrowerReturn() As IMethodResult
 
-        ' {0} is filled with the current time formatted as yyyyMMddhhmmss.
+        ' {0} is filled with the current time formatted as yyyyMMddHHmmss.
         Const ExportFileName = "PaymentDataExtract_{0}.csv"
 
         Try
 
             Dim exportFolderPath As String = String.Empty
 
-            Dim fileName As String = String.Format(ExportFileName, Now.ToString("yyyyMMddhhmmss"))
+            Dim fileName As String = String.Format(ExportFileName, Now.ToString("yyyyMMddHHmmss"))
             exportFolderPath = AppReg(_sysArgs).GrowerReturnExportFolder
 
             If String.IsNullOrEmpty(exportFolderPath) Then Throw New Exception("Please set grower return export folder in export settings.")
@@ -93,6 +93,8 @@ Public Class GrowerReturnExportPaymentsPlus
     ''' </summary>
     Private Function SetReturnsToExported(ByVal growerReturnIds As List(Of Integer)) As IMethodResult
 
+        Dim exportedIds As New List(Of Integer)
+
         Try
 
             For Each id As Integer In growerReturnIds
@@ -111,12 +113,22 @@ Public Class GrowerReturnExportPaymentsPlus
                     If methodResult.Result <> MethodResultStatus.Success Then
                         Throw New Exception($"cannot save grower return, {methodResult.ErrorMessage}")
                     End If
+
+                    exportedIds.Add(id)
                 End With
             Next
 
             Return New MethodResult(MethodResultStatus.Success)
 
         Catch ex As Exception
+
+            For Each exportedId As Integer In exportedIds
+                Dim revertReturn As New GrowerReturn(_sysArgs)
+                If revertReturn.OpenRecord(exportedId).Result = MethodResultStatus.Success Then
+                    revertReturn.Exported = False
+                    revertReturn.SaveRecord()
+                End If
+            Next
 
             Return New MethodResult(MethodResultStatus.FunctionError,
                                     $"Error setting grower returns to exported - {ex.Message}")

@@ -102,12 +102,14 @@ Public Class MgEdiExport
 
                 Dim asStream As MemoryStream = New MemoryStream()
 
-                Using sw As StreamWriter = New StreamWriter(asStream)
+                Using sw As StreamWriter = New StreamWriter(asStream, New UTF8Encoding(False), 1024, True)
                     For Each line In outputLines
                         sw.WriteLine(line)
                     Next
                     sw.Close()
                 End Using
+
+                asStream.Position = 0
 
                 Return New Tuple(Of Stream, String, String)(asStream, _fileName, "text/plain")
             End If
@@ -193,10 +195,12 @@ Public Class MgEdiExport
             End If
 
             If String.IsNullOrEmpty(dr.NzStr("CustomerProductCode")) Then
-                ' A pallet-base row with no customer product code still fails validation, but it
-                ' adds no message text.
+                ' A pallet-base row with no customer product code still fails validation, with a
+                ' message naming its pallet type.
                 If Not CBool(dr("IsPalletBase")) Then
                     sb.Append(String.Format("Customer Product Code missing from the loadout.{0}", vbCrLf))
+                Else
+                    sb.Append(String.Format("Customer Product Code missing for Pallet Type {0}.{1}", dr.NzStr("Unit"), vbCrLf))
                 End If
                 result = True
             End If
@@ -235,7 +239,7 @@ Public Class MgEdiExport
         For Each grw In dt.AsEnumerable().GroupBy(Function(row) New With {
                 Key .CustomerProductCode = CStr(row("CustomerProductCode")),
                 Key .HireEquipmentCode = CStr(row("HireEquipmentCode")),
-                Key .Tag = CStr(row("Tag"))
+                Key .Tag = row.NzStr("Tag")
                 })
 
             ' grw(0) is a row of the source table, so the summed Quantity and Amount are written
@@ -404,12 +408,14 @@ Public Class MgEdiExport
         ' path.
         WriteExportFile(outputLines, outputFilePath)
 
-        If Not FtpFileUploader.UploadFile(outputFilePath, server, _username, _password, errMsg, _useSsl) Then
-            Throw New Exception($"Unable to upload file to FTP server - {errMsg}")
-        End If
-
-        ' Delete "outputFilePath"
-        If File.Exists(outputFilePath) Then File.Delete(outputFilePath)
+        Try
+            If Not FtpFileUploader.UploadFile(outputFilePath, server, _username, _password, errMsg, _useSsl) Then
+                Throw New Exception($"Unable to upload file to FTP server - {errMsg}")
+            End If
+        Finally
+            ' Delete "outputFilePath"
+            If File.Exists(outputFilePath) Then File.Delete(outputFilePath)
+        End Try
 
         Return True
     End Function

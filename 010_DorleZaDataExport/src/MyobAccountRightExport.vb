@@ -138,7 +138,7 @@ Public Class MyobAccountRightExport
 								 })
 
 		' These grouping keys decide which lines are summed into one output row.
-		For Each invoice In invoiceData.AsEnumerable.GroupBy(Function(g) New With {.invoice = g("Invoice No"), .accNo = g("Account No"), .taxcode = g("TaxCode"), .accdes = g("AccountingDescription")})
+		For Each invoice In invoiceData.AsEnumerable.GroupBy(Function(g) New With {Key .invoice = g("Invoice No"), Key .accNo = g("Account No"), Key .taxcode = g("TaxCode"), Key .accdes = g("AccountingDescription")})
 			Dim newRow = newTable.NewRow
 
 			Dim accountName As String = ""

@@ -124,8 +124,8 @@ Public Class MyobAdvanceExport : Implements IAccountingExport
             For Each invGrp In singleInvoiceRecords.GroupBy(Function(dr) dr.NzInt("OrderID"))
                 For Each prodGrp In invGrp.GroupBy(Function(dr) dr.NzStr("ProductCode"))
                     ' The first row of each OrderID and ProductCode group is changed in place and
-                    ' then copied into dtNew. Only Quantity is summed (for example 10, 5 and 5
-                    ' give 20); every other column keeps the first row's value.
+                    ' then copied into dtNew. Quantity and Amount are summed (for example 10, 5
+                    ' and 5 give 20); every other column keeps the first row's value.
                     Dim ivlFirstProdRec = prodGrp.First
                     'Set InvoiceNumber to OrderNumber - remove invoice number
                     Dim invoiceStringValue As String = ivlFirstProdRec.NzStr("InvoiceNumber")
@@ -135,6 +135,7 @@ Public Class MyobAdvanceExport : Implements IAccountingExport
                     ivlFirstProdRec("InvoiceNumber") = invoiceStringValue.Substring(0, invoiceStringValue.IndexOf("/"))    'Assumed InvoiceNumber is like 123/1  We should strip the  /1  or whatever suffix
                     'Set Quantity to sum of quantity for all lines in group
                     ivlFirstProdRec("Quantity") = prodGrp.Sum(Function(dr) dr.NzDec("Quantity"))
+                    ivlFirstProdRec("Amount") = prodGrp.Sum(Function(dr) dr.NzDec("Amount"))
                     'Import first row of this grouping into new datatable
                     dtNew.ImportRow(ivlFirstProdRec)
                 Next
@@ -190,7 +191,7 @@ Public Class MyobAdvanceExport : Implements IAccountingExport
                 det.Branch = row.NzStr("Branch")
                 det.Description = row.NzStr("ProductDescription")
                 det.LineNbr = row.NzInt("LineNumber")
-                det.Qty = row.NzInt("Quantity")
+                det.Qty = row.NzDec("Quantity")
                 det.Subaccount = row.NzStr("SubAccount")
                 det.UnitPrice = row.NzDec("UnitPrice")
                 ' Lines with a zero unit price are dropped before the tax totals, so they add
@@ -252,7 +253,7 @@ Public Class MyobAdvanceExport : Implements IAccountingExport
             Dim lstSiTaxDetail As New List(Of MyobAdvancedJson_SalesInvoiceTaxDetail)
             Dim td As New MyobAdvancedJson_SalesInvoiceTaxDetail
             td.TaxRate = GSTRate.GetGSTRate(Now, _sysArgs)
-            td.TaxID = "GSTFREE"
+            td.TaxID = "GST"
 
             Dim tdZeroRate As New MyobAdvancedJson_SalesInvoiceTaxDetail
             tdZeroRate.TaxRate = 0

@@ -234,7 +234,8 @@ Public Class MyobExport
                     ' cost.
                     If transportCost > 0 Then
                         Dim row As DataRow = data.NewRow
-                        row.ItemArray = data.Rows(0).ItemArray.Clone
+                        row.ItemArray = group.First.ItemArray.Clone
+                        row.Item("ProductCode") = ""
 
                         row.Item("Account") = frieghtCode
                         row.Item("AccountDescription") = frieghtDescription

@@ -343,6 +343,9 @@ Public Class NorreroEdiExport
 
         AddConsignmentSender(consignment, dt, doc)
         AddConsignmentReceiver(consignment, dt, doc)
+        _totalItems = 0
+        _totalWeight = 0
+        _totalCubic = 0
         ' Product lines must come before AddConsignmentTotals, because the totals read the fields
         ' these lines add to. Pallet lines add nothing to the totals.
         AddProductConsignmentLines(consignment, dt, doc)
@@ -493,16 +496,16 @@ Public Class NorreroEdiExport
             Select Case measureProperty
                 Case "WEIGHT"
                     Dim totalWeight = dt.AsEnumerable.Sum(Function(row) RadExtensions.NzDec(row, "TotalWeight"))
-                    ' "n2" uses the current culture with grouping, so 1234.5 becomes "1,234.50"
-                    ' under en-US. The consignment total uses CStr, which gives "1234.5".
-                    value.InnerText = totalWeight.ToString("n2")
+                    ' "0.00" with the invariant culture has no grouping, so 1234.5 becomes
+                    ' "1234.50". The consignment total uses CStr, which gives "1234.5".
+                    value.InnerText = totalWeight.ToString("0.00", System.Globalization.CultureInfo.InvariantCulture)
                     unit.InnerText = "KG"
                     _totalWeight += totalWeight
                 Case "CUBIC"
                     ' Cubic is a fixed 0.01 per line, so the total is 0.01 times the product line
                     ' count. For example, three lines give 0.03.
                     Dim totalCubic As Decimal = 0.01D
-                    value.InnerText = totalCubic.ToString("n2")
+                    value.InnerText = totalCubic.ToString("0.00", System.Globalization.CultureInfo.InvariantCulture)
                     unit.InnerText = "M3"
                     _totalCubic += totalCubic
             End Select
@@ -579,7 +582,7 @@ Public Class NorreroEdiExport
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
         Catch ex As Exception
             _sysArgs.ObjectEvents.CacheDrop()
-            Return New MethodResult(IMethodResult.MethodResultStatus.Permanent)
+            Return New MethodResult(IMethodResult.MethodResultStatus.Permanent, ex.Message)
         End Try
     End Function
 
@@ -602,9 +605,10 @@ Public Class NorreroEdiExport
                 _exportData = dt.Copy
             End Using
         Catch ex As Exception
-            ' Any query error leaves the data as Nothing, which callers report as "No data found
-            ' for export."
+            ' Any query error leaves the data as Nothing and is passed on to the caller with its
+            ' message.
             _exportData = Nothing
+            Throw
         End Try
     End Sub
 

@@ -45,6 +45,7 @@ Public Class PackSummaryWebApiExport
 	''' Export the pack summaries to the API
 	''' </summary>
 	Public Function ExportPackSummaries() As IMethodResult
+		Dim flagSetHere As Boolean = False
 		Try
 			Dim reg = Registry.AppReg(_sysArgs)
 
@@ -55,6 +56,7 @@ Public Class PackSummaryWebApiExport
 			End If
 
 			reg.PackSummaryPushInProgress = True
+			flagSetHere = True
 			reg = Nothing
 			Dim result As IMethodResult = New MethodResult(IMethodResult.MethodResultStatus.Success)
 			Dim errMessage As String = String.Empty
@@ -116,7 +118,7 @@ Public Class PackSummaryWebApiExport
 		Catch ex As Exception
 			Return New MethodResult(IMethodResult.MethodResultStatus.Unsuccessful, ex.Message)
 		Finally
-			Registry.AppReg(_sysArgs).PackSummaryPushInProgress = False
+			If flagSetHere Then Registry.AppReg(_sysArgs).PackSummaryPushInProgress = False
 		End Try
 	End Function
 

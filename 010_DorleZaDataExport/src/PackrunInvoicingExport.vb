@@ -167,7 +167,7 @@ Public Class PackrunInvoicingExport
         totalGross += Enumerable.Sum(throughputDt.AsEnumerable(), Function(dr) dr.NzDec("Total"))
 
         For Each dr As DataRow In throughputDt.Rows
-            Dim line As String = String.Join(",", "LINE", dr.NzStr("Branch"), dr.NzStr("VarietyCode"), dr.NzStr("VarietyDescription"), dr.NzStr("GradeCode"), dr.NzStr("Code"), dr.NzStr("Description"), dr.NzDec("Quantity"), dr.NzDec("Rate").ToString("0.000000"))
+            Dim line As String = String.Join(",", "LINE", CsvField(dr.NzStr("Branch")), CsvField(dr.NzStr("VarietyCode")), CsvField(dr.NzStr("VarietyDescription")), CsvField(dr.NzStr("GradeCode")), CsvField(dr.NzStr("Code")), CsvField(dr.NzStr("Description")), dr.NzDec("Quantity"), dr.NzDec("Rate").ToString("0.000000"))
 
             throughputLines.Add(line)
         Next
@@ -186,7 +186,7 @@ Public Class PackrunInvoicingExport
         totalGross += Enumerable.Sum(packagingDt.AsEnumerable(), Function(dr) dr.NzDec("Total"))
 
         For Each dr As DataRow In packagingDt.Rows
-            Dim line As String = String.Join(",", "LINE", dr.NzStr("Branch"), dr.NzStr("VarietyCode"), dr.NzStr("VarietyDescription"), dr.NzStr("GradeCode"), dr.NzStr("Code"), dr.NzStr("Description"), dr.NzDec("Quantity"), dr.NzDec("Rate").ToString("0.000000"))
+            Dim line As String = String.Join(",", "LINE", CsvField(dr.NzStr("Branch")), CsvField(dr.NzStr("VarietyCode")), CsvField(dr.NzStr("VarietyDescription")), CsvField(dr.NzStr("GradeCode")), CsvField(dr.NzStr("Code")), CsvField(dr.NzStr("Description")), dr.NzDec("Quantity"), dr.NzDec("Rate").ToString("0.000000"))
 
             packagingLines.Add(line)
         Next
@@ -200,6 +200,14 @@ Public Class PackrunInvoicingExport
         ' example, a rate of 15 gives 0.15, and a gross of 200 gives 30 GST.
         Dim rate As Decimal = (GSTRate.GetGSTRate(PackrunInvoicePeriod.InvoiceDate, _sysArgs)) / 100
         Return (gross * rate)
+    End Function
+
+    Private Function CsvField(value As String) As String
+        If value Is Nothing Then Return value
+        If value.IndexOfAny({","c, """"c, ControlChars.Cr, ControlChars.Lf}) >= 0 Then
+            Return """" & value.Replace("""", """""") & """"
+        End If
+        Return value
     End Function
 
     ''' <summary>

@@ -161,7 +161,7 @@ Public Class PortEDIExport
             Dim grossWeight As Double = CType(Despatch.GrossWeight, Double)
 
             ' Example: a gross weight of 24000 plus a tare of 3800 is written as "27800.000". "f3"
-            ' uses the current culture's decimal separator.
+            ' uses the invariant culture's decimal separator.
             If reg.PortEdiIncludeTareInGrossWeight Then
                 grossWeight = grossWeight + CType(Despatch.ContainerTareWeight, Double)
             End If
@@ -181,7 +181,7 @@ Public Class PortEDIExport
                 ShippingLine = Despatch.Order.ShippingCompany.EdiCode
             End If
 
-            AppendXmlElementWithValue(Container_Element, "VerifiedGrossMass", grossWeight.ToString("f3"))
+            AppendXmlElementWithValue(Container_Element, "VerifiedGrossMass", grossWeight.ToString("f3", System.Globalization.CultureInfo.InvariantCulture))
             AppendXmlElementWithValue(Container_Element, "VerifiedEntity", EDI_Entity)
             AppendXmlElementWithValue(Container_Element, "Status", "F")
             AppendXmlElementWithValue(Container_Element, "Category", "E")

@@ -46,12 +46,12 @@ Public Class PortEDIExportHelper
         Dim emailSubject = String.Format("{0}_{1}_{2}",
                                          despatch.DespatchRef,
                                          despatch.ContainerNumber,
-                                         Now.ToString("yyyyMMddhhmmss"))
+                                         Now.ToString("yyyyMMddHHmmss"))
         Dim fileName = exporter.FileName
 
         Dim mailer = New PortEdiEmailManager(_sysArgs)
         mailer.CreateMailMessage(toAddresses, ccAddresses, emailSubject, "", "")
-        mailer.AddAttachment(New Tuple(Of Stream, String, String)(ediStream, fileName, "application/json"))
+        mailer.AddAttachment(New Tuple(Of Stream, String, String)(ediStream, fileName, "application/xml"))
         mailer.SendMailMessage()
 
 

@@ -73,7 +73,8 @@ Public Class PrilaVikEdiExport
                     defaultExportFile.Close()
                 End If
                 If Not String.IsNullOrEmpty(_emailAddressOrAddresses) Then
-                    EmailCSVFile(memStream)
+                    Dim riEmail = EmailCSVFile(memStream)
+                    If riEmail.Result <> IMethodResult.MethodResultStatus.Success Then Throw New Exception(riEmail.ErrorMessage)
                 End If
                 Return New MethodResult(IMethodResult.MethodResultStatus.Success)
             Catch ex As Exception
@@ -197,7 +198,7 @@ Public Class PrilaVikEdiExport
 			, CONVERT(VARCHAR(10), MIN(dbo.Despatch.DespatchDate), 103) AS DespatchDate
 			, '' AS HealthCertificate
 			, [Order].ContainerReleaseNo AS ContainerRelease
-			, CAST([Order].Comment AS varchar) AS Comments
+			, CAST([Order].Comment AS varchar(max)) AS Comments
 			, [Order].PONumber AS EntryID
 			, '' AS AmendmentNumber
 			, [Order].ShipmentTypeId AS ImportPermit
@@ -218,7 +219,7 @@ FROM
 			, Port.PortCode
 			, ShippingCompany.EDICode
 			, [Order].ContainerReleaseNo
-			, CAST([Order].Comment AS varchar)
+			, CAST([Order].Comment AS varchar(max))
 			, [Order].PONumber
 			, [Order].ShipmentTypeId"
 

@@ -8,7 +8,7 @@ Public Class ProductLineDataFetch
 
     Public Sub FetchData(tran As DbTransaction, dataSet As DataSyncDataSet, Optional filters As Object = Nothing) Implements IDataFetch.FetchData
         Dim despatchId As Integer = filters
-        Dim additionalWhereCriteria As String = " WHERE DespatchPack.DespatchId = @DespatchId"
+        Dim additionalWhereCriteria As String = If(despatchId > 0, " WHERE DespatchPack.DespatchId = @DespatchId", "")
 
         ' ProductLineCode is BatchId_PackrunId_ProductID followed by the harvest and packed dates
         ' as yyyymmdd (style 112). Batch 12, run 34 and product 56 start "12_34_56_". A NULL in
@@ -52,7 +52,7 @@ Public Class ProductLineDataFetch
     ''' carrying two markets gives two rows.
     ''' </summary>
     Private Sub PopulateMarkets(tran As DbTransaction, dataSet As DataSyncDataSet, despatchId As Integer)
-        Dim additionalWhereCriteria As String = " WHERE DespatchPack.DespatchId = @DespatchId"
+        Dim additionalWhereCriteria As String = If(despatchId > 0, " WHERE DespatchPack.DespatchId = @DespatchId", "")
 
         Dim prodLineAdapter As New SqlDataAdapter("SELECT DISTINCT CAST(Batch.BatchId AS varchar) + '_' + CAST(Packrun.PackrunId AS varchar) + '_' + CAST(Pack.ProductID AS varchar) AS ProductLineCode, Market.MarketCode FROM DespatchPack INNER JOIN Pack ON DespatchPack.PackId = Pack.PackID INNER JOIN Pallet ON DespatchPack.PalletId = Pallet.PalletId INNER JOIN PalletMarket ON Pallet.PalletId = PalletMarket.PalletId INNER JOIN Market ON PalletMarket.MarketId = Market.MarketId INNER JOIN PackJob ON Pack.PackJobID = PackJob.PackJobID INNER JOIN Packrun ON PackJob.PackrunID = Packrun.PackrunId INNER JOIN Batch ON Packrun.BatchId = Batch.BatchId" & additionalWhereCriteria, tran.Connection)
 

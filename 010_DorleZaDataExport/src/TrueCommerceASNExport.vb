@@ -232,22 +232,28 @@ Partial Public Class TrueCommerceASNExport
         ' ContentLength must be set before GetRequestStream, and exactly this many bytes must then
         ' be written.
         request.ContentLength = dataBytes.Length
-        Dim requestStream As IO.Stream = request.GetRequestStream
-        requestStream.Write(dataBytes, 0, dataBytes.Length)
-        requestStream.Close()
+        Using requestStream As IO.Stream = request.GetRequestStream
+            requestStream.Write(dataBytes, 0, dataBytes.Length)
+        End Using
 
         ' GetResponse throws a WebException for error statuses, so those reach the caller as
         ' exceptions. The check below only separates 200 from other success codes such as 202.
-        Dim responseStream = request.GetResponse.GetResponseStream()
+        Dim response As WebResponse
+        Try
+            response = request.GetResponse
+        Catch ex As WebException
+            If ex.Response IsNot Nothing Then ex.Response.Close()
+            Throw
+        End Try
 
-        ' Only a 200 status counts as success. The response body is returned either way.
-        If CType(request.GetResponse(), HttpWebResponse).StatusCode = HttpStatusCode.OK Then success = True
+        Using response
+            ' Only a 200 status counts as success. The response body is returned either way.
+            If CType(response, HttpWebResponse).StatusCode = HttpStatusCode.OK Then success = True
 
-        Dim reader As New System.IO.StreamReader(responseStream)
-        responseMessage = reader.ReadToEnd
-
-        reader.Close()
-        responseStream.Close()
+            Using reader As New System.IO.StreamReader(response.GetResponseStream())
+                responseMessage = reader.ReadToEnd
+            End Using
+        End Using
 
         Return success
     End Function
@@ -350,7 +356,7 @@ Partial Public Class TrueCommerceASNExport
         Loop
 
         idx = palletNumber.Length - 2
-        Do While idx >= 1
+        Do While idx >= 0
             EvenNumbers = EvenNumbers + CType(palletNumber.Substring(idx, 1), Integer)
             idx -= 2
         Loop
@@ -419,7 +425,7 @@ Partial Public Class TrueCommerceASNExport
                         If prodBO.OpenRecord(prodToOrderProdBo.OrderProductId).Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Throw New Exception(String.Format("Unable to open product record with product code: {0}", gtin))
                     End If
 
-                Else
+                ElseIf OrderedProductOrderLineId >= 0 Then
 
                     ' Uses the order line's product. A missing order line fails the lookup, and
                     ' the GTIN is returned.

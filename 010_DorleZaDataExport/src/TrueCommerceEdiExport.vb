@@ -226,10 +226,10 @@ Public Class TrueCommerceEdiExport
 
                 _orderId = .OrderId
                 If (.Order.Despatches.Count > 1) Then
-                    ' In single-invoice mode the header and the despatched-quantity total are read
-                    ' for the first despatch of the order rather than the one passed in, while the
-                    ' lines are filtered by OrderID. The file name still uses the passed
-                    ' despatchId.
+                    ' In single-invoice mode the header is read for the first despatch of the
+                    ' order rather than the one passed in, while the lines and the
+                    ' despatched-quantity total are filtered by OrderID. The file name still uses
+                    ' the passed despatchId.
                     _despatchId = CInt(.Order.Despatches.FirstOrDefault.ID)
                 End If
                 ' In single-invoice mode the transport cost is the sum over all despatches on the
@@ -351,10 +351,11 @@ Public Class TrueCommerceEdiExport
         Dim dt = FetchTableFromDatabase(selectText, whereText, groupText, filterParams, errMsg)
         If (dt Is Nothing) Then Return Nothing
         For Each r As DataRow In dt.Rows
-            ' The header query is Top(1), so this loop runs at most once. The total uses the same
-            ' DespatchID filter as the header, so in single-invoice mode it covers only
-            ' _despatchId and not the whole order.
-            r("DispatchedQuantity") = FetchDespatchedQuantity(whereText, groupText, filterParams, errMsg)
+            ' The header query is Top(1), so this loop runs at most once. In single-invoice mode the
+            ' total uses the OrderID filter, the same as the lines, so it covers the whole order.
+            Dim qtyParams As List(Of IFilterParameter) = If(_generateSingleInvoice, BuildQueryArgs("OrderID", _orderId, ViewName), filterParams)
+            Dim qtyWhere As String = If(_generateSingleInvoice, Torvovia.Core.Data.CreateWhereFromArrayList(qtyParams), whereText)
+            r("DispatchedQuantity") = FetchDespatchedQuantity(qtyWhere, groupText, qtyParams, errMsg)
         Next
         Return dt
     End Function
@@ -693,29 +694,32 @@ Public Class TrueCommerceEdiExport
         request.ContentLength = dataBytes.Length
 
         ' Write the request
-        Dim requestStream As Stream = request.GetRequestStream()
-        requestStream.Write(dataBytes, 0, dataBytes.Length)
-        requestStream.Close()
+        Using requestStream As Stream = request.GetRequestStream()
+            requestStream.Write(dataBytes, 0, dataBytes.Length)
+            requestStream.Close()
+        End Using
 
         ' Do the request to get the response
-        Dim response As WebResponse = request.GetResponse()
-        Dim responseStream As Stream = response.GetResponseStream()
-        ' This conversion needs an HTTP or HTTPS URI in _server, since only those schemes return
-        ' an HttpWebResponse.
-        Dim httpResponse As HttpWebResponse = response
+        Using response As WebResponse = request.GetResponse()
+            Dim responseStream As Stream = response.GetResponseStream()
+            ' This conversion needs an HTTP or HTTPS URI in _server, since only those schemes return
+            ' an HttpWebResponse.
+            Dim httpResponse As HttpWebResponse = response
 
-        ' GetResponse throws a WebException for error statuses, so that path never gets here. A
-        ' 2xx other than 200, such as 201, returns False, and UploadFile treats it as a failed
-        ' POST.
-        If httpResponse.StatusCode = HttpStatusCode.OK Then
-            result = True
-        End If
+            ' GetResponse throws a WebException for error statuses, so that path never gets here. A
+            ' 2xx other than 200, such as 201, returns False, and UploadFile treats it as a failed
+            ' POST.
+            If httpResponse.StatusCode = HttpStatusCode.OK Then
+                result = True
+            End If
 
-        Dim responseReader As New StreamReader(responseStream)
-        responseText = responseReader.ReadToEnd()
-        responseReader.Close()
-        responseStream.Close()
-        responseMessage = responseText
+            Using responseReader As New StreamReader(responseStream)
+                responseText = responseReader.ReadToEnd()
+                responseReader.Close()
+            End Using
+            responseStream.Close()
+            responseMessage = responseText
+        End Using
         Return result
     End Function
 

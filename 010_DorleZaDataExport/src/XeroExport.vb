@@ -159,11 +159,12 @@ Public Class XeroExport
                 New DataColumn("TypeId") With {.DefaultValue = 0}
      })
         ' Only Key members take part in equality for VB anonymous types, so rows group by invoice
-        ' number and type alone. Variety is read from the group's first row.
+        ' number, type, variety and whether the line is a sale.
         For Each grp In saleDt.AsEnumerable.GroupBy(Function(g) New With {
                              Key .Reference = g("InvoiceNumber"),
                              Key .Type = g("TypeId"),
-                             .Variety = g("Variety")})
+                             Key .Variety = g("Variety"),
+                             Key .IsSale = g("IsSale")})
 
             Dim newRow As DataRow = xeroTable.NewRow
             newRow("*ContactName") = grp(0)("Code")

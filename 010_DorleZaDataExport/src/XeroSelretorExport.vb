@@ -291,7 +291,7 @@ Public Class XeroSelretorExport
 "'' AS POCountry, REPLACE(Despatch.DespatchRef, '/', '') AS InvoiceNumber, [Order].PONumber AS Reference, '' AS InvoiceDate, " & _
 "'' AS DueDate, DebitNote.DebitDate AS InvoiceDateUnmodified, DebitNote.DebitDate AS DueDateUnmodified, " & _
 "'' AS InventoryItemCode, '' AS Description, 1 AS Quantity, " & _
-"'' AS UnitAmount, SUM(DebitNoteLine.Quantity * DebitNoteLine.Rate) * -1 AS UnitAmountUnmodified, " & _
+"'' AS UnitAmount, SUM(DebitNoteLine.Quantity * DebitNoteLine.Rate) AS UnitAmountUnmodified, " & _
 "'' AS Discount, AccountingBranch.AccountingBranchCode AS AccountCode, " & _
 "CASE DebitNoteLine.GSTApplicable WHEN 0 THEN 'No Tax' ELSE '' END AS TaxType," & _
 " '' AS TrackingName1, '' AS TrackingOption1, " & _
@@ -426,7 +426,7 @@ Public Class XeroSelretorExport
     ' table. Operational-cost tables have no GST flag columns, and removing them there would
     ' throw.
     If dt.Rows.Count > 0 Then
-      If dt(0)("InvoiceType") = "Sales" OrElse dt(0)("InvoiceType") = "Credit" Then
+      If dt(0)("InvoiceType") = "Sales" OrElse dt(0)("InvoiceType") = "Credit" OrElse dt(0)("InvoiceType") = "Debit" Then
         dt.Columns.Remove("OrderLineGST")
         dt.Columns.Remove("DespatchGST")
       End If

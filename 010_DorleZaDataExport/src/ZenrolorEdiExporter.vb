@@ -98,6 +98,7 @@ Public Class ZenrolorEdiExporter
 
             Return attachmentList
         Catch ex As Exception
+            msysargs.ObjectEvents.CacheDrop()
             msysargs.ShowErr(Me, ex.Message)
             Return Nothing
         End Try
@@ -149,7 +150,7 @@ Public Class ZenrolorEdiExporter
         Dim filterParams As New List(Of IFilterParameter)
         filterParams = BuildQueryArgs(args)
         returnDt = FetchData(filterParams, args)
-        ' FetchAsDataTable also returns Nothing when the query fails, so a query error is
+        ' FetchAsDataTable passes a query error on to the caller, so only an empty result is
         ' reported as no data.
         If returnDt Is Nothing OrElse returnDt.Rows.Count = 0 Then
             args.errmsg = "No data to export"
@@ -410,8 +411,8 @@ Public Class ZenrolorEdiExporter
                 Return oreturndatatable
             End Using
         Catch ex As Exception
-            ' Any failure returns Nothing, which InitEDI reports as "No data to export".
-            Return Nothing
+            ' Any failure is passed on to the caller with its own message.
+            Throw
         End Try
     End Function
 

@@ -2,6 +2,7 @@ Imports DorleZa.BusinessObjects
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
 Imports System.Xml
+Imports System.Globalization
 
 ''' <summary>
 ''' Checks an XML purchase order before import. Customer ids, group ids and matched product ids
@@ -75,7 +76,7 @@ Public Class B2bePurchaseOrderXmlHelper
     ''' <summary>
     ''' A missing element gives "", 0, False or Constants.EmptyDateValue. A date element that is
     ''' present but empty throws in CDate, because only the numeric fields treat empty text as 0.
-    ''' CDate and CDbl parse with the current culture.
+    ''' CDate parses with the current culture; numeric fields parse with the invariant culture.
     ''' </summary>
     Public Sub New(node As XmlNode)
       PONumber = If(IsNothing(node("PONumber")), "", node("PONumber").InnerText)
@@ -98,12 +99,12 @@ Public Class B2bePurchaseOrderXmlHelper
       If IsNothing(node("FXRate")) Then
         FXRate = 0
       Else
-        FXRate = If(String.IsNullOrEmpty(node("FXRate").InnerText), 0, CDbl(node("FXRate").InnerText))
+        FXRate = If(String.IsNullOrEmpty(node("FXRate").InnerText), 0, Double.Parse(node("FXRate").InnerText, CultureInfo.InvariantCulture))
       End If
       If IsNothing(node("GSTRate")) Then
         GSTRate = 0
       Else
-        GSTRate = If(String.IsNullOrEmpty(node("GSTRate").InnerText), 0, CDbl(node("GSTRate").InnerText))
+        GSTRate = If(String.IsNullOrEmpty(node("GSTRate").InnerText), 0, Double.Parse(node("GSTRate").InnerText, CultureInfo.InvariantCulture))
       End If
 
       Comment = If(IsNothing(node("Comment")), "", node("Comment").InnerText)
@@ -141,7 +142,7 @@ Public Class B2bePurchaseOrderXmlHelper
       If IsNothing(node("UnitPrice")) Then
         UnitPrice = 0
       Else
-        UnitPrice = If(String.IsNullOrEmpty(node("UnitPrice").InnerText), 0, CDbl(node("UnitPrice").InnerText))
+        UnitPrice = If(String.IsNullOrEmpty(node("UnitPrice").InnerText), 0, Double.Parse(node("UnitPrice").InnerText, CultureInfo.InvariantCulture))
       End If
       If IsNothing(node("GSTApplicable")) Then
         GSTApplicable = False

@@ -32,11 +32,13 @@ Public Class BCCustLedgerEntries
     End Sub
     Private Sub UpdateProgressBar(progress As Double, Optional errMsg As String = "")
         ' Progress arrives as a fraction from 0 to 1 and is sent as a percentage, so 0.25 becomes
-        ' 25. This needs a BCImport, whereas ProcessMethodResult works without one.
-        _baseImport.UpdateProgress(progress * 100, errMsg)
+        ' 25. Without a BCImport it does nothing, as with ProcessMethodResult.
+        If _baseImport IsNot Nothing Then
+            _baseImport.UpdateProgress(progress * 100, errMsg)
+        End If
     End Sub
     Public Sub ShowError(errMsg As String)
-        _baseImport.UpdateProgress(_progress, errMsg)
+        _baseImport.UpdateProgress(_progress * 100, errMsg)
     End Sub
     Public Function GetCustLedgerEntries() As IEnumerable(Of BcCustLedgerEntriesJson)
 

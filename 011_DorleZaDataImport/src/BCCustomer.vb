@@ -47,7 +47,7 @@ Public Class BCCustomer
     End Sub
 
     Public Sub ShowError(ByVal errMsg As String)
-        _baseImport.UpdateProgress(_progress, errMsg)
+        UpdateProgressBar(_progress, errMsg)
     End Sub
 
     Public Function GetCustomers() As IEnumerable(Of BcCustomerJson)
@@ -126,13 +126,13 @@ Public Class BCCustomer
                         entityFound = True
                     Else
                         Dim errMsg = $"Error Importing Entity: {ph.billToCustomerNo} for Customer: {ph.no}. No Customer Data Mapping with Posting Group: {billToCust?.customerPostingGroup} Found."
-                        _baseImport.UpdateProgress(recNo / customers.Count, errMsg)
+                        UpdateProgressBar(_progress, errMsg)
                         Continue For
                     End If
                 End If
                 If Not entityFound AndAlso Not customerDataMappings.Any(Function(x) x.PostingGroup = billToCust.customerPostingGroup) Then
                     Dim errMsg = $"Error Importing Entity: {ph.billToCustomerNo} for Customer: {ph.no}. No Customer Data Mapping with Posting Group: {billToCust.customerPostingGroup} Found."
-                    _baseImport.UpdateProgress(recNo / customers.Count, errMsg)
+                    UpdateProgressBar(_progress, errMsg)
                     Continue For
                 End If
                 If Not entityFound Then
@@ -148,7 +148,7 @@ Public Class BCCustomer
 
             '' If this is a Bill To address and there are Ship to address we do not import this separate as a customer, 
             If String.IsNullOrEmpty(ph.billToCustomerNo) AndAlso customers.Count(Function(x) x.billToCustomerNo = ph.no) > 0 Then
-                _baseImport.UpdateProgress(recNo / customers.Count, "")
+                UpdateProgressBar(_progress)
                 Continue For
             Else
 
@@ -158,7 +158,7 @@ Public Class BCCustomer
                     shipToAddresses = shipToCreator.GetShipToAddresses
                 End If
 
-                Dim resultV As IMethodResult = customer.OpenRecordByCustomerCode(ph.no)
+                Dim resultV As IMethodResult = customer.OpenRecordByCustomerCode(ph.no.Substring(0, Math.Min(20, ph.no.Length)))
                 If resultV.Result <> IMethodResult.MethodResultStatus.Success Then
                     customer.AddNew()
                 End If
@@ -282,7 +282,7 @@ Public Class BCCustomer
         Dim entityAddress = New EntityAddress(_sysArgs)
         Dim entityComm = New EntityCommunication(_sysArgs)
         With custJson
-            If entity.OpenRecordByEntityCode(.no).Result <> IMethodResult.MethodResultStatus.Success Then
+            If entity.OpenRecordByEntityCode(.no.Substring(0, Math.Min(20, .no.Length))).Result <> IMethodResult.MethodResultStatus.Success Then
                 entity.AddNew()
                 ' The code is set only when the entity is created, so existing entities keep their
                 ' code.

@@ -26,14 +26,14 @@ Public Class BCCustomerPriceGroup
     End Sub
     Public Sub ProcessMethodResult(methodResult As IMethodResult)
         If _baseImport IsNot Nothing Then
-            _baseImport.ProcessMethodResult(methodResult, _progress)
+            _baseImport.ProcessMethodResult(methodResult, _progress * 100)
         End If
     End Sub
     Private Sub UpdateProgressBar(progress As Double, Optional errMsg As String = "")
         _baseImport.UpdateProgress(progress * 100, errMsg)
     End Sub
     Public Sub ShowError(errMsg As String)
-        _baseImport.UpdateProgress(_progress, errMsg)
+        _baseImport.UpdateProgress(_progress * 100, errMsg)
     End Sub
 
     Public Function GetPriceGroups() As IEnumerable(Of BcCustomerPriceGroupJson)

@@ -216,9 +216,12 @@ Public Class BCImport
             {"scope", "https://api.businesscentral.dynamics.com/.default"}
         }
         Dim content = New FormUrlEncodedContent(values)
-        ' Blocks on .Result until the token endpoint answers. Any failure propagates to the
-        ' caller.
-        Dim response = JsonSerialisationHelper.GetJsonObject(Of BCTokenResponse)(client.PostAsync(url, content).Result)
+        ' Blocks on .Result until the token endpoint answers. A failed request propagates to the
+        ' caller. A refusal keeps neither the token nor the expiry, so the next check asks again
+        ' and the API call that follows reports the refusal.
+        Dim httpResponse = client.PostAsync(url, content).Result
+        If Not httpResponse.IsSuccessStatusCode Then Return
+        Dim response = JsonSerialisationHelper.GetJsonObject(Of BCTokenResponse)(httpResponse)
         Token = response.access_token
         ' Expiry is set to one hour after the token arrives. The expires_in value in the
         ' response is not read.

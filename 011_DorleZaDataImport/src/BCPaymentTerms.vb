@@ -102,7 +102,9 @@ Public Class BCPaymentTerms
         End If
     End Sub
     Private Sub UpdateProgressBar(progress As Double, Optional errMsg As String = "")
-        _baseImport.UpdateProgress(progress * 100, errMsg)
+        If _baseImport IsNot Nothing Then
+            _baseImport.UpdateProgress(progress * 100, errMsg)
+        End If
     End Sub
 End Class
 Public Class BcPaymentTermsResponse

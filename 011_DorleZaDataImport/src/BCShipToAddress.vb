@@ -90,9 +90,8 @@ Public Class BCShipToAddress
                 ' -1 marks no facility. A blank location code gets -1 silently; only a code that
                 ' was given but not found is reported.
                 ea.SourceFacilityId = -1
-                If Not String.IsNullOrWhiteSpace(shipToAddress.locationCode) Then
-                    ' Needs a BCCustomer to have been passed in. ProcessMethodResult is the only
-                    ' member that checks for one.
+                If _baseImport IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(shipToAddress.locationCode) Then
+                    ' Reported only when a BCCustomer has been passed in.
                     _baseImport.ShowError($"Unable to find Facility: {shipToAddress.locationCode} for Customer: {shipToAddress.customerNo}, Address: {shipToAddress.code}")
                 End If
             End If
@@ -103,7 +102,7 @@ Public Class BCShipToAddress
                 ' Same rule as the facility: -1 when not found, reported only for a non-blank
                 ' code.
                 ea.TransportCompanyId = -1
-                If Not String.IsNullOrWhiteSpace(shipToAddress.shippingAgentCode) Then
+                If _baseImport IsNot Nothing AndAlso Not String.IsNullOrWhiteSpace(shipToAddress.shippingAgentCode) Then
                     _baseImport.ShowError($"Unable to find Transport Company: {shipToAddress.shippingAgentCode} for Customer: {shipToAddress.customerNo}, Address: {shipToAddress.code}")
                 End If
             End If

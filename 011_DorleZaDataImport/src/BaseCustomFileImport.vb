@@ -158,8 +158,8 @@ Public MustInherit Class BaseCustomFileImport
         If dataTable.Columns.Count <> FieldList.Count Then
             'we will have to see if something like a new field to name mapping has been added in the UI
             Dim missingFields As New List(Of String)
-            For Each field In FieldList
-                If Not dataTable.Columns.Contains(field) Then
+            For Each field In dataTable.Columns.Cast(Of DataColumn).Select(Function(dc) dc.ColumnName)
+                If Not FieldList.Contains(field, StringComparer.OrdinalIgnoreCase) Then
                     'find the equivalent field name if any
                     Dim columnName = mappingTable.AsEnumerable.Where(Function(dr) dr.NzStr("ImportFieldName") = field).FirstOrDefault.NzStr("ColumnName")
 

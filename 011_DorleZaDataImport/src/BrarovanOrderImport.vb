@@ -493,8 +493,8 @@ Public Class BrarovanOrderImport
 
                 lineNumber = lineNumber.Replace(">", "")
 
-                ' The Catch below also catches this, so a row with the wrong field count is
-                ' skipped rather than failing the import.
+                ' The Catch below also catches this, so a row with the wrong field count fails
+                ' the order's lines and so the import.
                 If lineContents.Count <> 7 Then Throw New Exception("Order lines are not in the required format.")
 
                 ' Leading zeros are dropped, e.g. ">00123" gives "123". This value is used as the
@@ -511,7 +511,7 @@ Public Class BrarovanOrderImport
                 amount = CDec(lineContents(6))
 
             Catch ex As Exception
-                Continue For
+                Return New MethodResult(IMethodResult.MethodResultStatus.Fail, ex.Message)
             End Try
 
             ' deal with the item based on the type ( leave the empty string for now until it is decided how to deal with new lines in existing orders)

@@ -27,6 +27,8 @@ Public Class BcImportBase
     ''' Starts at Date.MinValue, so the first request always fetches a token.
     ''' </summary>
     Private _tokenExpirationTime As Date
+    Private _apiClient As HttpClient
+    Private Shared ReadOnly _tokenClient As New HttpClient
 
 #End Region
 
@@ -51,11 +53,14 @@ Public Class BcImportBase
 #Region " Private Methods "
 
     Private Function Client() As HttpClient
-        Dim apiClient = New HttpClient
+        If _apiClient Is Nothing Then
+            _apiClient = New HttpClient
+        End If
         CheckAndRefreshToken()
-        apiClient.DefaultRequestHeaders.Add("Authorization", $"Bearer {_token}")
+        _apiClient.DefaultRequestHeaders.Remove("Authorization")
+        _apiClient.DefaultRequestHeaders.Add("Authorization", $"Bearer {_token}")
 
-        Return apiClient
+        Return _apiClient
     End Function
 
     Private ReadOnly Property Url(apiRoute As String) As String
@@ -92,7 +97,7 @@ Public Class BcImportBase
 
         Dim content As FormUrlEncodedContent = New FormUrlEncodedContent(requestData)
 
-        Dim response = JsonSerialisationHelper.GetJsonObject(Of BCTokenResponse)(New HttpClient().PostAsync(tokenEndpoint, content).Result)
+        Dim response = JsonSerialisationHelper.GetJsonObject(Of BCTokenResponse)(_tokenClient.PostAsync(tokenEndpoint, content).Result)
 
         _token = response.access_token
         ' Lifetime is fixed at one hour from now; the reply's own expiry is not read.

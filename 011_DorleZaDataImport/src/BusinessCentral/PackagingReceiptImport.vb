@@ -323,9 +323,9 @@ Namespace BusinessCentral
 
                         .PackagingMaterialReceiptId = receipt.ID
                         .PackagingMaterialId = packagingMaterial.ID
-                        ' Quantity and lot come from the first line of each group only. Further
-                        ' lines with the same material, lot and bin add nothing to the quantity.
-                        .Quantity = lineGroup.First.quantity
+                        ' Quantity is summed over all lines of each group. The lot comes from
+                        ' the first line.
+                        .Quantity = lineGroup.Sum(Function(l) l.quantity)
                         .BatchNumber = lineGroup.First.lotNo
                         .PackagingLocationId = GetPackagingLocationId(lineGroup.Key.location, facility.NzInt("FacilityId"))
 

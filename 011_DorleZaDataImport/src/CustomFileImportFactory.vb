@@ -40,6 +40,8 @@ Public Class CustomFileImportFactory
                 Return CustomFileFormatImportMethod.CustomFileFormatImportMethodIndex.InwardsReceiptImport
             Case GetType(SalesInvoiceImport)
                 Return CustomFileFormatImportMethod.CustomFileFormatImportMethodIndex.SalesInvoiceImport
+            Case GetType(OrderImport)
+                Return CustomFileFormatImportMethod.CustomFileFormatImportMethodIndex.OrderImport
             Case Else
                 Throw New NotImplementedException("This import method has not been implemented.")
         End Select

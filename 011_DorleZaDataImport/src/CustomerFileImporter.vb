@@ -441,6 +441,10 @@ Public Class CustomerFileImporter
                     End If
                     errorsExist = True
                     RaiseUpdateDetailsEvent($"Line {lineNumber}: Error creating {e.ClassNameAsWords} for entity code '{entityCode}'. {msgResult.ErrorMessage}")
+                    If saveRecords.Count <= 1 Then
+                        lineNumber += (From cDr In _customerData.AsEnumerable
+                                       Where entityCode = cDr.NzStr(EntityStrings.EntityCode)).Count
+                    End If
                 Else
                     ' add this code to the mapping table so it can be used by other import routines
                     AddValidCodeToMappingObject(EntityStrings.EntityCode, entityCode, "", CInt(e.ID))

@@ -65,11 +65,14 @@ Public Class CustomerPricingImporter
             ClearTempFileData()
             Exit Sub
         End If
-        importResult = ProcessImport()
-        If importResult.Result <> MethodResultStatus.Success Then
-            RaiseEvent ImportError(importResult)
-        End If
-        Me.ClearTempFileData()
+        Try
+            importResult = ProcessImport()
+            If importResult.Result <> MethodResultStatus.Success Then
+                RaiseEvent ImportError(importResult)
+            End If
+        Finally
+            Me.ClearTempFileData()
+        End Try
 
     End Sub
 
@@ -151,6 +154,7 @@ Public Class CustomerPricingImporter
         Dim mr As MethodResult = New MethodResult(MethodResultStatus.Success)
         Dim idColumnName As String = _fileData.Columns(0).ColumnName
         _sysArgs.ObjectEvents.CacheStart()
+        Try
         Using connection = DirectCast(_sysArgs, SystemArguments).Db.CreateConnection()
             connection.Open()
             ' Period and pricing writes share this transaction. Any exception rolls back
@@ -173,7 +177,9 @@ Public Class CustomerPricingImporter
             End Try
 
         End Using
-        _sysArgs.ObjectEvents.CacheDrop()
+        Finally
+            _sysArgs.ObjectEvents.CacheDrop()
+        End Try
         Return mr
     End Function
 
@@ -226,7 +232,10 @@ Public Class CustomerPricingImporter
                     pricingPeriod.PricingPeriodTypeId = PricingPeriodType.PricingPeriodTypeIndex.Day
                     pricingPeriod.StartDate = startPeriod.StartOfDay
                     pricingPeriod.EndDate = startPeriod.EndOfDay
-                    pricingPeriod.SaveRecord()
+                    Dim periodSaveResult As IMethodResult = pricingPeriod.SaveRecord()
+                    If Not periodSaveResult.Result = MethodResultStatus.Success Then
+                        Throw New Exception(periodSaveResult.ErrorMessage)
+                    End If
 
                 End If
                 _customerPricingPeriods.Add(startPeriod, pricingPeriod.ID)

@@ -118,7 +118,10 @@ Public Class DataImportHelper
                 newRequestRow.RevisionNumber = newJsonRequest.RevisionNumber
                 newRequestRow.GardeLinCode = newJsonRequest.DeliveryAddressCode
                 newRequestRow.GardeLinConnectionId = newJsonRequest.GardeLinConnectionId
-                newRequestRow.ContainerReleaseNo = newJsonRequest.ContainerReleaseNo
+                ' ContainerReleaseNo takes precedence; an empty one keeps the ReleaseNumber set above.
+                If Not String.IsNullOrEmpty(newJsonRequest.ContainerReleaseNo) Then
+                    newRequestRow.ContainerReleaseNo = newJsonRequest.ContainerReleaseNo
+                End If
                 newRequestRow.VentSetting = newJsonRequest.VentSetting
                 newRequestRow.HumiditySetting = newJsonRequest.HumiditySetting
                 newRequestRow.TemperatureSetting = newJsonRequest.TemperatureSetting

@@ -90,7 +90,7 @@ Public Class DataImportMethods
 
                 If isHeaders Then
                     isHeaders = False
-                    Dim headers = line.Split(","c)
+                    Dim headers = SplitCsvLine(line)
                     For Each header As String In headers
                         header = Regex.Replace(header, """", String.Empty)
                         result.Columns.Add(header)
@@ -99,7 +99,7 @@ Public Class DataImportMethods
                     Dim dr = result.NewRow
 
                     Dim items As New List(Of Object)
-                    For Each cell In line.Split(","c)
+                    For Each cell In SplitCsvLine(line)
                         ' Quotes are stripped only when the cell begins or ends with one, so "x"
                         ' becomes x while a"b is kept as it is.
                         If cell.StartsWith("""") OrElse cell.EndsWith("""") Then
@@ -184,6 +184,32 @@ Public Class DataImportMethods
         End Using
 
         Return result
+    End Function
+
+    ''' <summary>
+    ''' Splits one line on commas. Only a cell that begins with a quote is quoted, and commas in it
+    ''' are kept; a quote inside an unquoted cell, as in a"b, is plain text.
+    ''' </summary>
+    Private Shared Function SplitCsvLine(line As String) As String()
+        Dim fields As New List(Of String)
+        Dim current As New System.Text.StringBuilder
+        Dim quoted As Boolean = False
+        Dim inQuotes As Boolean = False
+        For Each ch As Char In line
+            If ch = """"c AndAlso (quoted OrElse current.Length = 0) Then
+                quoted = True
+                inQuotes = Not inQuotes
+                current.Append(ch)
+            ElseIf ch = ","c AndAlso Not inQuotes Then
+                fields.Add(current.ToString)
+                current.Clear()
+                quoted = False
+            Else
+                current.Append(ch)
+            End If
+        Next
+        fields.Add(current.ToString)
+        Return fields.ToArray
     End Function
 
     Private Shared Function GetCellValue(cell As Cell, sharedStringPart As SharedStringTablePart, cellFormats As CellFormats, numberingFormats As NumberingFormats) As Object

@@ -137,8 +137,8 @@ Public Class DispatchRequestImport
 			order.VentSetting = dispatchrequestrow.VentSetting
 			order.HumiditySetting = dispatchrequestrow.HumiditySetting
 			order.TemperatureSetting = dispatchrequestrow.TemperatureSetting
-			order.DocumentCutOff = dispatchrequestrow.ShipmentRowByShipment_DispatchRequest.DocumentCutOff
-			order.CutOff = dispatchrequestrow.ShipmentRowByShipment_DispatchRequest.CutOffDate
+			order.DocumentCutOff = If(dispatchrequestrow.ShipmentRowByShipment_DispatchRequest, dataSource.Shipment.First()).DocumentCutOff
+			order.CutOff = If(dispatchrequestrow.ShipmentRowByShipment_DispatchRequest, dataSource.Shipment.First()).CutOffDate
 			order.ContainerDepot = dispatchrequestrow.ContainerDepot
 
 			Dim shipmentRow = dataSource.Shipment.FirstOrDefault(Function(x) x.ShipmentNumber = dispatchrequestrow.ShipmentNumber)
@@ -164,7 +164,7 @@ Public Class DispatchRequestImport
 				order.LoadPortId = DataImportHelper.GetBusinessObjectId(_loadPorts, NameOf(Port.PortCode), dataSource.Shipment.First().LoadPortCode, -1)
 				order.ShippingCompanyId = DataImportHelper.GetBusinessObjectId(_shippingCompany, NameOf(ShippingCompany.ShippingCompanyName), dataSource.Shipment.First().ShippingCompanyName, -1)
 
-				order.VesselId = DataImportHelper.GetBusinessObjectId(_vessel, NameOf(Vessel.VesselCode), dataSource.Vessel.First().VesselCode, -1)
+				order.VesselId = DataImportHelper.GetBusinessObjectId(_vessel, NameOf(Vessel.VesselCode), dataSource.Shipment.First().VesselCode, -1)
 				order.Voyage = dataSource.Shipment.First().VoyageCode
 			End If
 
@@ -173,6 +173,7 @@ Public Class DispatchRequestImport
 
 			If _mr.Result <> IMethodResult.MethodResultStatus.Success Then
 				_importErrors.Add(String.Format("Error saving Dispatch Request '{0}': {1}", dispatchrequestrow.DispatchRequestNumber, _mr.ErrorMessage))
+				Continue For
 			Else
 				If (hasWebPortalUser) Then
 					' the order is from web portal and has been changed from rejected to pending
@@ -186,7 +187,7 @@ Public Class DispatchRequestImport
 
 			' An order keeps at most one despatch per source facility. A matching one is updated
 			' in place instead of being duplicated.
-			despatch = order.Despatches.FirstOrDefault(Function(d) d.SourceFacilityId = sourceFacilityId)
+			despatch = order.Despatches.FirstOrDefault(Function(d) d.SourceFacilityId = If(sourceFacilityId = 0, -1, sourceFacilityId))
 
 			If despatch Is Nothing Then
 				despatch = New Despatch(sysArgs, dbTrans)

@@ -102,8 +102,10 @@ Public Class DispatchRequestImporter
                 tran.Commit()
             End If
 
-        Catch
-
+        Catch ex As Exception
+            If warnings.Count = 0 Then
+                warnings.Add(ex.Message)
+            End If
         End Try
 
         'Close the connection

@@ -10,6 +10,7 @@ Public Class DispatchRequestLineImport
 	Private _product As Product
 	Private _order As Order
 	Private _despatch As Despatch
+	Private _facility As BusinessObjects.Facility
 
 	''' <summary>
 	''' Every business object shares the caller's transaction.
@@ -40,6 +41,7 @@ Public Class DispatchRequestLineImport
 		Dim filterArgument = New BusinessObjects.OrderLine.FilterArguments
 
 		Init(sysArgs, dbTrans)
+		_facility = facility
 		Dim orderLine As New BusinessObjects.OrderLine(sysArgs, dbTrans)
 		For Each lineRow As DispatchRequestDataSet.DispatchRequestLineRow In dataSource.DispatchRequestLine.Rows
 			If CancelImport Then
@@ -112,7 +114,10 @@ Public Class DispatchRequestLineImport
 				' Quantity zero means remove the line. Pallets are unallocated before the
 				' delete, and the delete is skipped if that fails.
 				If lineRow.Quantity = 0 Then
-					SaveResult = UnallocatePalletsBeforeDelete(sysArgs, dbTrans, CInt(orderLine.ID), CInt(_despatch.ID))
+					SaveResult = New MethodResult(IMethodResult.MethodResultStatus.Successful)
+					If _despatch IsNot Nothing Then
+						SaveResult = UnallocatePalletsBeforeDelete(sysArgs, dbTrans, CInt(orderLine.ID), CInt(_despatch.ID))
+					End If
 					If SaveResult.Result <> IMethodResult.MethodResultStatus.Successful Then
 						errorMessages.Add(String.Format("Unable to remove product {0} from the order: {1}", orderLine.Product.ProductCode, SaveResult.ErrorMessage))
 						Continue For
@@ -178,6 +183,9 @@ Public Class DispatchRequestLineImport
 			filterArguments.OrderNumber("=") = requestRow.DispatchRequestNumber
 			filterArguments.GardeLinConnectionId("=") = requestRow.GardeLinConnectionId
 			If _order.OpenRecordByFilterArguments(filterArguments).Result = IMethodResult.MethodResultStatus.Successful Then
+				_despatch = _order.Despatches.
+				Where(Function(d) d.SourceFacilityId = CInt(_facility.ID)).
+				FirstOrDefault
 				Dim lineIds = dataSource.DispatchRequestLine.
 				Where(Function(lineRow) lineRow.DispatchRequestNumber = _order.OrderNumber AndAlso lineRow.GardeLinConnectionId = _order.GardeLinConnectionId).
 				Select(Function(x) x.DispatchRequestLineId).ToList
@@ -190,7 +198,10 @@ Public Class DispatchRequestLineImport
 						errorMessages.Add(String.Format("Unable to remove order line {0} (request line id:{1}) as it has despatched packs", ol.LineNumber, ol.RequestLineId))
 					Else
 						' A failed unallocation is recorded, but deletion is still attempted.
-						Dim SaveResult As IMethodResult = UnallocatePalletsBeforeDelete(sysArgs, dbTrans, ol.ID, _despatch.ID)
+						Dim SaveResult As IMethodResult = New MethodResult(IMethodResult.MethodResultStatus.Successful)
+						If _despatch IsNot Nothing Then
+							SaveResult = UnallocatePalletsBeforeDelete(sysArgs, dbTrans, ol.ID, _despatch.ID)
+						End If
 						If SaveResult.Result <> IMethodResult.MethodResultStatus.Successful Then
 							errorMessages.Add(String.Format("Unable to remove order line {0} from the order: {1}", ol.LineNumber, SaveResult.ErrorMessage))
 						End If

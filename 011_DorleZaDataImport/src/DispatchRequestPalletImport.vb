@@ -49,14 +49,18 @@ Public Class DispatchRequestPalletImport
         ' RemoveObsoletePallets releases every pallet on this facility's despatch.
         If dataSource.DispatchRequestPallet.Rows.Count = 0 Then
             'If no allocations have been provided in the import, remove any allocated pallets that are no longer present.
-            _order.OpenRecordByGardeLinRequestIdAndGardeLinConnectionId(dataSource.DispatchRequest.First().GardeLinId, dataSource.DispatchRequest.First().GardeLinConnectionId)
-            _despatch = _order.Despatches.Where(Function(d) d.SourceFacilityId = facility.ID).FirstOrDefault()
+            For Each requestRow As DispatchRequestDataSet.DispatchRequestRow In dataSource.DispatchRequest
+                _order.OpenRecordByGardeLinRequestIdAndGardeLinConnectionId(requestRow.GardeLinId, requestRow.GardeLinConnectionId)
+                _despatch = _order.Despatches.Where(Function(d) d.SourceFacilityId = facility.ID).FirstOrDefault()
+                If _order.ID = 0 OrElse _despatch Is Nothing Then
+                    Continue For
+                End If
 
-            If Not RemoveObsoletePallets(errMsg, _despatch.GetPalletsOnDespatchIncludingAllocated, dataSource, Nothing, dbTrans) Then
-                Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.FailWithRollBack, errMsg)
-            Else
-                Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful)
-            End If
+                If Not RemoveObsoletePallets(errMsg, _despatch.GetPalletsOnDespatchIncludingAllocated, dataSource, Nothing, dbTrans) Then
+                    Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.FailWithRollBack, errMsg)
+                End If
+            Next
+            Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful)
         End If
 
         result = New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful)
@@ -150,6 +154,9 @@ Public Class DispatchRequestPalletImport
 
             If pallIndicator.OpenRecordByPalletIndicatorCode(thisPalletIndicator.PalletIndicatorCode).Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful Then
                 pallToPalletIndicator.PalletIndicatorId = pallIndicator.ID
+            Else
+                errMsg = String.Format("Could not find Pallet Indicator: {0}", thisPalletIndicator.PalletIndicatorCode)
+                Return False
             End If
 
             ' This check runs after AddNew, so a duplicate link leaves the new record unsaved and

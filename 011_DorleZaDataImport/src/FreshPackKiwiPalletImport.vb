@@ -23,10 +23,10 @@ Public Class FreshPackKiwiPalletImport
 	''' </summary>
 	Public Function ImportPalletData() As IMethodResult
 		Dim result As IMethodResult
-		result = FetchKiwiPlusData()
-		' Taken after the fetch returns. If the fetch or processing fails, the next run asks
+		' Taken before the fetch starts. If the fetch or processing fails, the next run asks
 		' again from the previous date.
 		Dim currentTime As DateTime = Now()
+		result = FetchKiwiPlusData()
 		If result.Result = IMethodResult.MethodResultStatus.Success Then
 			result = New FreshPackKiwiPalletProcess(_sysArgs).ProcessDataSet(_palletData)
 		ElseIf result.ErrorMessage.ToLower().Contains("no data found") Then
@@ -80,6 +80,16 @@ Public Class FreshPackKiwiPalletImport
 				' Communication errors are returned as a result instead of being thrown to the
 				' caller.
 				Return (New MethodResult(ex))
+			Finally
+				If service.State = CommunicationState.Faulted Then
+					service.Abort()
+				Else
+					Try
+						service.Close()
+					Catch
+						service.Abort()
+					End Try
+				End If
 			End Try
 		End If
 	End Function

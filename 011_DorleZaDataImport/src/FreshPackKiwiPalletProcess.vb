@@ -165,7 +165,10 @@ Public Class FreshPackKiwiPalletProcess
                 ValidateProductCodes(productCodes)
 
                 ' now we should generate pack numbers
-                GeneratePackNumbers(palletRows)
+                Dim packNumberResult As IMethodResult = DirectCast(GeneratePackNumbers(palletRows), IMethodResult)
+                If packNumberResult.Result <> IMethodResult.MethodResultStatus.Success Then
+                    Throw New ApplicationException(packNumberResult.ErrorMessage)
+                End If
 
                 ' create packruns for all records that are populated. records may not be because we derive the required packrun name from the import file name. The rationale is that in each import file,
                 ' there is only 1 packrun. If we decide that we want to populate the packrun name for each row, we don't have to change our code, but we simply reading this info from the column passsed.
@@ -688,7 +691,7 @@ Public Class FreshPackKiwiPalletProcess
             For Each materialGroup In packrunPack.GroupBy(Function(row) row.NzStr("material"))
                 Dim product As Product = GetProduct(materialGroup.Key)
                 Dim packDate As Date = GetDateFromIso(materialGroup(0), "packiso")
-                Dim packNumberList As List(Of String) = packrunPack.Select(Function(x) GetFormattedPackNumber(x.NzStr("packid"))).ToList()
+                Dim packNumberList As List(Of String) = materialGroup.Select(Function(x) GetFormattedPackNumber(x.NzStr("packid"))).ToList()
 
                 Dim weight As Decimal
                 If product.Produce.RequiresInwardsWeights Then
@@ -821,6 +824,7 @@ Public Class FreshPackKiwiPalletProcess
         Dim passed As Boolean = False
         ' This is read once before the loop, so every attempt uses the same padding length.
         Dim packingCodeLength As Integer = Registry.AppReg(_sysArgs).PackingCodeLength
+        Try
         Do While passed = False
 
             Try
@@ -870,6 +874,11 @@ Public Class FreshPackKiwiPalletProcess
                 dbTrans.Commit()
                 passed = True
             Catch ex As Exception
+                Try
+                    dbTrans.Rollback()
+                Catch
+                End Try
+                dbTrans.Dispose()
                 Threading.Thread.Sleep(500)
                 ' The next attempt runs in a new RepeatableRead transaction on the same
                 ' connection.
@@ -883,8 +892,11 @@ Public Class FreshPackKiwiPalletProcess
             End If
 
         Loop
-
-        myConn.Close()
+        Finally
+            dbTrans.Dispose()
+            myConn.Close()
+            myConn.Dispose()
+        End Try
 
         Return packNumber
 

@@ -278,6 +278,7 @@ Public Class GardeLinMasterDataImport
         Dim masterDataImporterFactory As GardeLinMasterDataImporterFactory
         ' Every CacheStart is matched by the CacheDrop in Finally, which also runs on Exit Sub
         ' and on exceptions.
+        _webServiceErrBuilder.Clear()
         _sysArgs.ObjectEvents.CacheStart()
         Try
             masterDataImporterFactory = New GardeLinMasterDataImporterFactory
@@ -322,8 +323,8 @@ Public Class GardeLinMasterDataImport
 
         Catch ex As Exception
             RaiseEvent ImportError("Import Error: " & ex.Message)
-            ' The builder is never cleared, so errors gathered by earlier runs on this
-            ' instance are also returned.
+            ' The builder is cleared at the start of each run, so only errors from this
+            ' run are returned.
             _webServiceErrBuilder.Append(ex.Message)
         Finally
             _sysArgs.ObjectEvents.CacheDrop()

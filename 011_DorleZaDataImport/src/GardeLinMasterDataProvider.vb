@@ -50,6 +50,7 @@ Public Class GardeLinMasterDataProvider
 		' tablesToFetch must not be Nothing, because ToArray is called on it. A False return
 		' gives a Failed result carrying whatever errorMessage holds after the call; it starts
 		' as an empty string.
+		Try
 		If Not client.GetGardeLinMasterData(MasterDataSet, tablesToFetch.ToArray, errorMessage) Then
 
 			' Close runs on both the failure and success paths before returning.
@@ -59,6 +60,10 @@ Public Class GardeLinMasterDataProvider
 			client.Close()
 			Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Successful)
 		End If
+		Catch
+			client.Abort()
+			Throw
+		End Try
 
 
 	End Function

@@ -110,16 +110,20 @@ Public Class GardeLinWebApiMasterDataImport
 
             ImportInProgress = True
 
-            RaiseEvent MessageChanged("Fetching data from GardeLin...")
-            'All master data is first fetched from GardeLin and stored in 
-            'memory
-            methodResult = productMasterData.FetchMasterData(gardeLinConnectionId,
-                                                            siteCode,
-                                                            MasterDataObjectsToImport)
+            Try
+                RaiseEvent MessageChanged("Fetching data from GardeLin...")
+                'All master data is first fetched from GardeLin and stored in 
+                'memory
+                methodResult = productMasterData.FetchMasterData(gardeLinConnectionId,
+                                                                siteCode,
+                                                                MasterDataObjectsToImport)
 
-            If methodResult.Result <> IMethodResult.MethodResultStatus.Successful Then
-                Throw New Exception(methodResult.ErrorMessage)
-            End If
+                If methodResult.Result <> IMethodResult.MethodResultStatus.Successful Then
+                    Throw New Exception(methodResult.ErrorMessage)
+                End If
+            Finally
+                ImportInProgress = False
+            End Try
 
             ' The in-progress flag only covers the fetch. It is cleared before any record is
             ' saved.

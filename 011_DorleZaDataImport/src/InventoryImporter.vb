@@ -607,7 +607,8 @@ Public Class InventoryImporter
                     ' Validation has confirmed every load number is the same, so the first one
                     ' stands for the whole file. An empty file sets Nothing.
                     _inwardsReceipt.ExternalLoadNumber = allLoadNumbers.FirstOrDefault
-                    If _inwardsReceipt.SaveRecord.Result <> MethodResultStatus.Successful Then
+                    readResult = _inwardsReceipt.SaveRecord
+                    If readResult.Result <> MethodResultStatus.Successful Then
                         Throw New Exception($"Error saving inwards receipt: {readResult.ErrorMessage}")
                     End If
                 End If
@@ -842,9 +843,9 @@ Public Class InventoryImporter
                         Dim uomQuantity As Decimal
 
 
-                        ' When several pack dates share a supplier and block, the first mapping
-                        ' added is used. If none exists, First throws InvalidOperationException.
-                        Dim tmp1 = allProducts(curProductCode).Where(Function(p) p.SupplierCode = curSupplierCode AndAlso p.SupplierModuleCode = curSupplierBlock).First
+                        ' The mapping for this row's pack date is used, since mappings and
+                        ' batches were keyed on it. If none exists, First throws InvalidOperationException.
+                        Dim tmp1 = allProducts(curProductCode).Where(Function(p) p.SupplierCode = curSupplierCode AndAlso p.SupplierModuleCode = curSupplierBlock AndAlso p.HarvestDate = curPackDate).First
                         curBatchId = tmp1.BatchId
                         plantingid = tmp1.PlantingId
                         productID = tmp1.ProductId

@@ -134,9 +134,9 @@ Public Class BCSupplier
             supplierEntityAddress.StreetNumber = bcSupplier.address
             supplierEntityAddress.StreetRoad = bcSupplier.address2
             supplierEntityAddress.CityTown = bcSupplier.city
-            supplierEntityAddress.Country = bcSupplier.county
+            supplierEntityAddress.Country = bcSupplier.countryRegionCode
             supplierEntityAddress.PostalCode = bcSupplier.postCode
-            supplierEntityAddress.Region = bcSupplier.countryRegionCode
+            supplierEntityAddress.Region = bcSupplier.county
             ProcessMethodResult(supplierEntityAddress.SaveRecord())
 
             ' A communication is added only when no record of the same type has this exact detail.
@@ -195,7 +195,7 @@ Public Class BCSupplier
             End If
             businessSupplier.PackagingMaterialSupplierCode = bcSupplier.no
             If String.IsNullOrWhiteSpace(bcSupplier.name) Then businessSupplier.PackagingMaterialSupplierDescription = bcSupplier.no Else businessSupplier.PackagingMaterialSupplierDescription = bcSupplier.name
-            businessSupplier.SaveRecord()
+            ProcessMethodResult(businessSupplier.SaveRecord())
 
 
             UpdateProgressBar(i / suppliers.Count())

@@ -49,9 +49,9 @@ Public Class MGSalesInvoiceImporter : Implements ISalesInvoiceImport
     End Sub
 
     ''' <summary>
-    ''' A missing file throws. Any failure after the transaction starts is rolled back, the
-    ''' object cache is dropped, and the error comes back as a Failed result instead of an
-    ''' exception.
+    ''' A missing file throws. Any failure before the commit is rolled back and the object
+    ''' cache is dropped. Any failure after the transaction starts comes back as a Failed
+    ''' result instead of an exception.
     ''' </summary>
     Public Function ImportSalesInvoice(filePath As String, Optional ByRef worker As BackgroundWorker = Nothing) As IMethodResult Implements ISalesInvoiceImport.ImportSalesInvoice
         If Not File.Exists(filePath) Then
@@ -66,6 +66,7 @@ Public Class MGSalesInvoiceImporter : Implements ISalesInvoiceImport
             connection.Open()
 
             Dim transaction As Common.DbTransaction = connection.BeginTransaction()
+            Dim committed As Boolean = False
             Try
                 _sysArgs.ObjectEvents.CacheStart()
                 ' The worker is kept in a field so ProcessLines can report progress. When it
@@ -74,22 +75,25 @@ Public Class MGSalesInvoiceImporter : Implements ISalesInvoiceImport
 
                 salesInvoiceFileData = PopulateDataTable(filePath)
 
-                ' The file record is keyed by the text after the last "/" in the path.
-                CreateImportRecord(filePath.Split("/").Last, transaction)
+                ' The file record is keyed by the text after the last "/" or "\" in the path.
+                CreateImportRecord(filePath.Split("/"c, "\"c).Last, transaction)
 
                 ProcessLines(salesInvoiceFileData, transaction)
 
                 ' The message is sent only after the commit, so whoever receives it sees the
                 ' saved file and its lines.
                 transaction.Commit()
+                committed = True
                 _sysArgs.ObjectEvents.CacheObjectTypeCommit()
                 ' A MessageId of zero or less means no message is sent.
                 If MessageId > 0 Then
                     _sysArgs.ObjectEvents.SendMessage(MessageId, _newSalesInvoiceFileId)
                 End If
             Catch ex As Exception
-                _sysArgs.ObjectEvents.CacheDrop()
-                transaction.Rollback()
+                If Not committed Then
+                    _sysArgs.ObjectEvents.CacheDrop()
+                    transaction.Rollback()
+                End If
                 importMethodResult = New MethodResult(IMethodResult.MethodResultStatus.Failed, ex.Message)
                 ' This jump skips the success result below.
                 GoTo methodExit
@@ -107,7 +111,7 @@ methodExit:
     ''' line is split on each comma with no quote handling, so quote marks stay in the values.
     ''' </summary>
     Private Function PopulateDataTable(filePath As String) As DataTable
-        Dim salesImporterStreamReader As New StreamReader(filePath)
+        Using salesImporterStreamReader As New StreamReader(filePath)
         Dim lineFromFile As String = salesImporterStreamReader.ReadLine()
         Dim columnNames As String() = lineFromFile.Split(",")
 
@@ -139,6 +143,7 @@ methodExit:
 
         salesImporterStreamReader.Dispose()
         Return dt
+        End Using
     End Function
 
     ''' <summary>
@@ -308,7 +313,10 @@ methodExit:
         End If
 
         '' Save the details
-        soin.SaveRecord(True)
+        Dim saveResult = soin.SaveRecord(True)
+        If saveResult.Result <> IMethodResult.MethodResultStatus.Successful Then
+            Throw New Exception(saveResult.ErrorMessage)
+        End If
         soin = Nothing
     End Sub
 
@@ -437,7 +445,7 @@ methodExit:
     Private Function FetchDispatchData(orderIds As IEnumerable(Of Integer)) As DataTable
         Dim despatchRecord As New Despatch(_sysArgs)
         Dim dt = despatchRecord.FetchListWithProperties(New Despatch.FilterArguments With {.OrderIds = orderIds.ToList},
-                                       New String() {"Exported"})
+                                       New String() {"OrderID", "Exported"})
 
         If dt.Rows.Count > 0 Then
             Return dt

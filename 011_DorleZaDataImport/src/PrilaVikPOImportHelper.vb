@@ -154,6 +154,9 @@ Public Class PrilaVikPOImportHelper
             Dim pattern As String = "[^0-9.]"
             ' Replace pattern on string
             Dim temp = System.Text.RegularExpressions.Regex.Replace(l(23), pattern, "")
+            ' Only a leading minus sign is kept, so a frozen setpoint such as "-18C" stays -18,
+            ' while "-" alone still gives 0.
+            If temp <> "" AndAlso l(23).TrimStart().StartsWith("-") Then temp = "-" & temp
             Dim vent = System.Text.RegularExpressions.Regex.Replace(l(24), pattern, "")
             Dim hum = System.Text.RegularExpressions.Regex.Replace(l(25), pattern, "")
             ' Empty results become "0" so Decimal.Parse and CInt in POLine get a number.

@@ -1,5 +1,6 @@
 Imports System.Data.Common
 Imports System.IO
+Imports Microsoft.VisualBasic.FileIO
 Imports DorleZa.BusinessObjects
 Imports DorleZa.DataImport.ProductFileImporter
 Imports DorleZa.Interfaces
@@ -72,6 +73,8 @@ Public Class ProductFileImporter
     ''' </summary>
     Private _validCodeToIdMap As List(Of ValidCodeToIdMap)
     Private _validationErrors As List(Of ValidationErrors)
+    ' File line number (1-based) of each row in _productData, in row order.
+    Private _productLineNumbers As List(Of Integer)
 
 #End Region
 
@@ -469,6 +472,7 @@ Public Class ProductFileImporter
             _productToPalletTypeData = New DataTable()
             _validationErrors = New List(Of ValidationErrors)
             _validCodeToIdMap = New List(Of ValidCodeToIdMap)
+            _productLineNumbers = New List(Of Integer)
 
             ' Columns must exist before LoadFileData assigns ItemArray values by position.
             CreateEmptyDataTables()
@@ -518,6 +522,7 @@ Public Class ProductFileImporter
             _productToPalletTypeData = Nothing
             _validationErrors = Nothing
             _validCodeToIdMap = Nothing
+            _productLineNumbers = Nothing
         End Try
     End Sub
 
@@ -560,7 +565,7 @@ Public Class ProductFileImporter
             ' The first line is a header.
             If ix = 0 Then Continue For
 
-            Dim columnValues As String() = productLines(ix).Split(","c)
+            Dim columnValues As String() = SplitCsvLine(productLines(ix))
 
             ' A line made only of commas, e.g. ",,,,", counts as blank and is skipped.
             If String.IsNullOrEmpty(String.Join(",", columnValues).Replace(",", "")) Then _
@@ -568,7 +573,8 @@ Public Class ProductFileImporter
 
             ' Only the first 53 values are product data; the rest is read by
             ' LoadProductToPalletTypeData.
-            Dim productArray As String() = columnValues.Take(ProductColumnCount).ToArray
+            Dim productArray As String() =
+                    columnValues.Concat(Enumerable.Repeat(String.Empty, ProductColumnCount)).Take(ProductColumnCount).ToArray
 
             ' Boolean columns must be normalised before CreateProducts calls CBool on them.
             ProcessBooleanConversion(productArray)
@@ -576,6 +582,7 @@ Public Class ProductFileImporter
             Dim dataRow = _productData.NewRow()
             dataRow.ItemArray = productArray
             _productData.Rows.Add(dataRow)
+            _productLineNumbers.Add(ix + 1)
         Next
     End Sub
 
@@ -585,7 +592,7 @@ Public Class ProductFileImporter
             ' rows.
             If ix = 0 Then Continue For
 
-            Dim columnValues As String() = productLines(ix).Split(","c)
+            Dim columnValues As String() = SplitCsvLine(productLines(ix))
 
             ' Example: with 53 product columns, the first group is file columns 53 to 57 and the
             ' second is 58 to 62 (0-based).
@@ -614,6 +621,21 @@ Public Class ProductFileImporter
             Next
         Next
     End Sub
+
+    ''' <summary>
+    ''' Splits one line on commas, keeping commas that sit inside double-quoted values.
+    ''' </summary>
+    Private Shared Function SplitCsvLine(line As String) As String()
+        Using parser As New TextFieldParser(New StringReader(line))
+            parser.TextFieldType = FieldType.Delimited
+            parser.SetDelimiters(",")
+            parser.HasFieldsEnclosedInQuotes = True
+            parser.TrimWhiteSpace = False
+            Dim fields As String() = parser.ReadFields()
+            If fields Is Nothing Then Return New String() {String.Empty}
+            Return fields
+        End Using
+    End Function
 
     ''' <summary>
     ''' In place, turns y/yes into TRUE and n/no/blank into FALSE, ignoring case. Any other value is
@@ -656,9 +678,11 @@ Public Class ProductFileImporter
 
         Dim errorsExist As Boolean = False
         Dim lineNumber As Integer = 2
+        Dim rowIndex As Integer = 0
 
         'Validate Product Data
         For Each dr As DataRow In _productData.Rows
+            lineNumber = _productLineNumbers(rowIndex)
             For Each col As DataColumn In _productData.Columns
                 If expansionFields.Contains(col.ColumnName) Then
                     ' Reads ProductFields again, so each call gets a fresh validator instance.
@@ -706,7 +730,7 @@ Public Class ProductFileImporter
                     Then errorsExist = True
             End If
 
-            lineNumber += 1
+            rowIndex += 1
 
             ' Returning Successful on cancel lets ImportProductFile raise ImportCancelled instead
             ' of a validation error.
@@ -939,6 +963,7 @@ Public Class ProductFileImporter
         Try
             Dim result As IMethodResult
             Dim lineNumber As Integer = 2
+            Dim rowIndex As Integer = 0
 
             ' The cache is started after the transaction begins and committed only after
             ' tran.Commit. Every path that doesn't commit drops it.
@@ -948,6 +973,7 @@ Public Class ProductFileImporter
                 _sysArgs.ObjectEvents.CacheStart()
 
                 For Each dr As DataRow In _productData.Rows
+                    lineNumber = _productLineNumbers(rowIndex)
                     Dim eProductCode As String = NzStr(dr, "Code")
                     ' Each record is created on the shared transaction, so they all commit
                     ' together or not at all.
@@ -1040,7 +1066,7 @@ Public Class ProductFileImporter
                     End If
 
                     busObj = Nothing
-                    lineNumber += 1
+                    rowIndex += 1
 
                     ' On cancel, nothing is committed and the cache is dropped. Successful is
                     ' returned so ImportProductFile raises ImportCancelled.

@@ -288,7 +288,7 @@ Public Class PurchaseOrderImportHelper
                 If pHelper.PurchaseOrderVersion > .PurchaseOrderVersion Then
                     .PurchaseOrderVersion = pHelper.PurchaseOrderVersion
 
-                    .FileName = fileName
+                    .FileName = fileName.Split("\").Last
                     .FileXml = doc.InnerXml
                     .Processed = False
                     .CustomerId = pHelper.PurchaseOrderCustomerId

@@ -20,8 +20,13 @@ Public Class SalesOrderDetailsImport
 
         Dim dispatchAddress As String = ""
         ' The address comes back through the second argument. It starts as an empty string.
-        webservice.GetDispatchAddresses(dispatchNumber, dispatchAddress)
-        webservice.Close()
+        Try
+            webservice.GetDispatchAddresses(dispatchNumber, dispatchAddress)
+            webservice.Close()
+        Catch
+            webservice.Abort()
+            Throw
+        End Try
         Return dispatchAddress
     End Function
 

@@ -444,7 +444,7 @@ Public Class SupplierFileImporter
                     If methodResultToReturn.Result = IMethodResult.MethodResultStatus.NoChangeRequired Then
                         'No need for correction but correct code anyway
                         code = codeToValidate
-                        row(columnIndex) = codeToValidate
+                        If columnName <> SupplierStrings.Brand AndAlso columnName <> SupplierStrings.Variety Then row(columnIndex) = codeToValidate
                     End If
                     ' The key is column name, code and parent code. GetIdFromMappingObject
                     ' reads this ID back when the records are created.

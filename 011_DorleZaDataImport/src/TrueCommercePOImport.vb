@@ -265,7 +265,7 @@ Public Class TrueCommercePOImport
                     If Registry.AppReg(_sysArgs).EnableOrderVersioning Then
                         RaiseEvent ProcessSuccess($"Creating Version...")
                         result = CreateOrderVersion(newOrder)
-                        CheckResult(result)
+                        If result.Result <> IMethodResult.MethodResultStatus.Successful Then RaiseEvent ProcessError(result)
                     End If
                     If Registry.AppReg(_sysArgs).SendPurchaseOrderNotification Then
                         Try

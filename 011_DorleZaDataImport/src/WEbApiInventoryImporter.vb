@@ -91,6 +91,7 @@ Public Class WebApiInventoryImporter
         _produces = New Produce(sysargs, tran).ListAsProduces
         _seasons = New Season(sysargs, tran).ListAsSeasons
         _palletIndicators = New PalletIndicator(sysargs, tran).ListAsPalletIndicators
+        _palletIndicatorTypes = New PalletIndicatorType(sysargs, tran).ListAsPalletIndicatorTypes
         _growingRegions = New GrowingRegion(sysargs, tran).ListAsGrowingRegions
         _marketers = New Marketer(sysargs, tran).ListAsMarketers()
         _masterDataManager = New WebApiMasterDataManager(sysargs)
@@ -193,6 +194,7 @@ Public Class WebApiInventoryImporter
 
             If createDbTran Then
                 tran.Commit()
+                conn.Close()
             End If
             result = New MethodResult(ResultStatus.Success)
         Catch ex As Exception
@@ -522,6 +524,7 @@ Public Class WebApiInventoryImporter
         End If
 
         palletIndicatorId = obj.ID
+        _palletIndicators.Add(obj)
 
         Return palletIndicatorId
     End Function

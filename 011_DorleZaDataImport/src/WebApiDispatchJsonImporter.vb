@@ -328,8 +328,8 @@ Public Class WebApiDispatchJsonImporter
         Dim fpmLotNumber As String = String.Empty
         Dim orgCode As String = Registry.AppReg(_sysargs).OrganisationCode
         Dim nextLotNumber As Integer = -1
-        Dim season As New Season(_sysargs)
-        Dim openResult As IMethodResult = season.OpenRecord(Registry.AppReg(_sysargs).DefaultSeasonId)
+        Dim season As New Season(_sysargs, _tran)
+        Dim openResult As IMethodResult = season.OpenRecord(Registry.AppReg(_sysargs, _tran).DefaultSeasonId)
         If Not openResult.IsSuccessful() Then openResult.Throw()
         nextLotNumber = season.NextLotNumber
         ' The season's counter is advanced and saved before the lot number is returned, so
@@ -351,7 +351,7 @@ Public Class WebApiDispatchJsonImporter
     Private Sub CreateMasterDataIfNotExist(ByRef dispatchJson As DispatchJson)
         Try
             With _webApiMasterDataManager
-                .ContainerTypes = dispatchJson.DispatchContainers.AsEnumerable().Select(Function(c) c.ContainerType)
+                If dispatchJson.DispatchContainers IsNot Nothing Then .ContainerTypes = dispatchJson.DispatchContainers.AsEnumerable().Select(Function(c) c.ContainerType)
                 If dispatchJson.Shipment IsNot Nothing Then
                     .ShipmentTypes = {dispatchJson.Shipment.ShipmentType}
                     .ShippingCompanys = {dispatchJson.Shipment.ShippingCompany}

@@ -46,6 +46,10 @@ Public Class WebApiGrowingMethodImport
 
         Dim methodResult As IMethodResult
 
+        If masterData.GrowingMethods Is Nothing Then
+            Exit Sub
+        End If
+
         For Each methodJson In masterData.GrowingMethods
 
             ' Checked before each record. Records saved earlier are left as they are.

@@ -46,6 +46,10 @@ Public Class WebApiGrowingRegionImport
 
         Dim methodResult As IMethodResult
 
+        If masterData.GrowingRegions Is Nothing Then
+            Exit Sub
+        End If
+
         For Each regionJson In masterData.GrowingRegions
 
             ' Checked before each record. Records saved earlier are left as they are.

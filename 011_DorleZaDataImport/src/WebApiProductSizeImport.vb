@@ -25,6 +25,7 @@ Public Class WebApiProductSizeImport
 
       ' Each size is saved once per produce, so 3 sizes and 4 produces give 12 saves. Cancelling
       ' takes effect only between sizes, never inside this loop.
+      Dim failedRes As IMethodResult = Nothing
       For Each produce As ProduceJson In masterData.Produces
         If produce.Id <= 0 Then Continue For
         res = feed.OpenRecordByProduceIdProductSizeCode(CInt(produce.Id), jsonObje.Code)
@@ -39,12 +40,14 @@ Public Class WebApiProductSizeImport
         If (res.Result = IMethodResult.MethodResultStatus.Successful) Then
           ' After the loop this holds the ID of the last produce's record that saved.
           jsonObje.Id = feed.ID
+        ElseIf failedRes Is Nothing Then
+          failedRes = res
         End If
       Next
 
       ' One event per size, raised after all its produces are handled, carrying the result of the
-      ' last save.
-      RaiseEvent RecordSaved(res, feed.ClassNameAsWords, jsonObje.Code)
+      ' first failed save, or else of the last save.
+      RaiseEvent RecordSaved(If(failedRes, res), feed.ClassNameAsWords, jsonObje.Code)
     Next
     feed = Nothing
 

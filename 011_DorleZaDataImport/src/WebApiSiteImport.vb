@@ -52,6 +52,10 @@ Public Class WebApiSiteImport
             ' copies the value back after the call and the entity ID is on the facility before
             ' SaveRecord. If the entity save fails, EntityId keeps its previous value.
             result = CreateEntity(gardeLinSite, facility.EntityId)
+            If result.Result <> IMethodResult.MethodResultStatus.Success Then
+                RaiseEvent RecordSaved(result, facility.ClassNameAsWords, gardeLinSite.Code)
+                Continue For
+            End If
             facility.FacilityCode = gardeLinSite.Code
             facility.FacilityDescription = gardeLinSite.Description
             facility.EnableSiteToSiteTransfers = gardeLinSite.EnableTransfers

@@ -66,8 +66,8 @@ Public Class WebApiSupplierImport
             End If
             result = entity.SaveRecord()
 
-            ' Each supplier raises two events: one for the entity and one for the supplier
-            ' record.
+            ' Each supplier raises an event for the entity and one for the supplier record, and
+            ' one more when its addresses fail to save.
             RaiseEvent RecordSaved(result, entity.ClassNameAsWords, gardeLinSupplier.Code)
             If result.Result = IMethodResult.MethodResultStatus.Success Then
                 ' If the entity save fails, Id keeps the value it arrived with, and that value
@@ -77,6 +77,9 @@ Public Class WebApiSupplierImport
 
             'Create the address for the Entity
             result = CreateEntityAddresses(gardeLinSupplier, CInt(gardeLinSupplier.Id))
+            If result.Result <> IMethodResult.MethodResultStatus.Success Then
+                RaiseEvent RecordSaved(result, _entityAddress.ClassNameAsWords, gardeLinSupplier.Code)
+            End If
 
             ' A new Supplier object is created for each record, unlike the entity object,
             ' which is reused.

@@ -13,6 +13,7 @@ Public Class XeroSalesInvoiceImportMethod
 
     Sub New(sysArgs As ISystemArguments, _transaction As System.Data.Common.DbTransaction, importer As SalesInvoiceImport)
         _sysArgs = sysArgs
+        Me._transaction = _transaction
         _importer = importer
     End Sub
 

@@ -126,7 +126,10 @@ Public Class DespatchProductSummaryChargeLineCalculator
                 Next
                 ' The deletes run before the bulk insert, so the new rows never sit beside the
                 ' lines they replace.
-                DeleteExistingRecords(deletedRecords, True)
+                Dim deleteResult As IMethodResult = DeleteExistingRecords(deletedRecords, True)
+                If deleteResult.Result <> IMethodResult.MethodResultStatus.Success Then
+                    Return deleteResult
+                End If
                 'write charge lines
                 Return PerformBulkInsert()
             End If
@@ -354,18 +357,24 @@ Public Class DespatchProductSummaryChargeLineCalculator
             sqlBulkCopy = New SqlBulkCopy(connection)
         End If
 
-        ' SqlBulkCopy receives the table name without square brackets.
-        sqlBulkCopy.DestinationTableName = bo.TableName.Replace("[", "").Replace("]", "")
+        Try
+            ' SqlBulkCopy receives the table name without square brackets.
+            sqlBulkCopy.DestinationTableName = bo.TableName.Replace("[", "").Replace("]", "")
 
-        For Each col As DataColumn In bulkData.Columns
-            If col.ColumnName <> bo.PrimaryKeyFieldName Then
-                sqlBulkCopy.ColumnMappings.Add(col.ColumnName, col.ColumnName)
+            For Each col As DataColumn In bulkData.Columns
+                If col.ColumnName <> bo.PrimaryKeyFieldName Then
+                    sqlBulkCopy.ColumnMappings.Add(col.ColumnName, col.ColumnName)
+                End If
+            Next
+
+            sqlBulkCopy.BulkCopyTimeout = 600
+            sqlBulkCopy.WriteToServer(bulkData)
+        Finally
+            sqlBulkCopy.Close()
+            If _dbTrans Is Nothing Then
+                connection.Dispose()
             End If
-        Next
-
-        sqlBulkCopy.BulkCopyTimeout = 600
-        sqlBulkCopy.WriteToServer(bulkData)
-        sqlBulkCopy.Close()
+        End Try
 
     End Sub
 

@@ -20,8 +20,8 @@ Public Class Calculator
     Private Property _cache As CalculatorCache
 
     ''' <summary>
-    ''' Pairs of (tipped, packed) run ids already met during this Calculate call, used to detect
-    ''' runs that tip into each other.
+    ''' Pairs of (tipped, packed) run ids already met during the current walk (one tipped run of
+    ''' one receipt), used to detect runs that tip into each other.
     ''' </summary>
     Private Property _previousPackrunPairs As List(Of Tuple(Of Integer, Integer))
 
@@ -277,6 +277,13 @@ Public Class Calculator
 
         Try
 
+            ' Runs met so far in this walk; more layers than runs means a run fed back into itself.
+            Dim walkedPackrunIds As New HashSet(Of Integer)(packrunRatios.Keys)
+            Dim layerCount = 0
+            ' Each walk starts with no pairs: a pair met while walking another receipt or tipped
+            ' run says nothing about this walk's shares, and would cut this walk short.
+            _previousPackrunPairs = New List(Of Tuple(Of Integer, Integer))
+
             Do
 
                 'Every iteration of this Do loop represents the processing of a layer of packruns.
@@ -319,6 +326,7 @@ Public Class Calculator
                     ' Accumulates, over every current-layer run feeding this tipped run, the
                     ' weight attributable to this receipt.
                     Dim packedRatio As Decimal = 0
+                    Dim skipTippedRun = False
 
                     For Each packedPackrunGroup In tippedPackrunGroup _
                                                    .GroupBy(Function(dr) dr.NzInt("PackedPackrunId"))
@@ -331,11 +339,10 @@ Public Class Calculator
 
                             If TestForImpossibleScenario(tippedPackrunGroup.Key,
                                                          packedPackrunGroup.Key) Then
-                                ' Returning here ends the whole layered walk for this tipped run,
-                                ' so this layer's packed records are not written either. It is one
-                                ' of the exits for layers that keep producing ratios, such as two
-                                ' runs tipping into each other.
-                                Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
+                                ' The pair has been met before, so this tipped run is left out of
+                                ' the next layer. This layer's packed records are still written.
+                                skipTippedRun = True
+                                Exit For
                             End If
 
                             'So now we have, for this tipped packrun, all the packruns they were tipped into.
@@ -373,6 +380,10 @@ Public Class Calculator
 
                     Next
 
+                    If skipTippedRun Then
+                        Continue For
+                    End If
+
                     'Now we get the result.
 
                     'Get the tipped weight for this packrun
@@ -406,9 +417,12 @@ Public Class Calculator
 
                 'Ratio should now be 0 for the run where the packruns packed 0% back into themselves.
                 packrunRatios = nextPackrunRatios
+                layerCount += 1
+                walkedPackrunIds.UnionWith(packrunRatios.Keys)
 
-                ' Stops when no run in this layer had onward tipping with a nonzero total.
-                If packrunRatios.Keys.Count = 0 Then
+                ' Stops when no run in this layer had onward tipping with a nonzero total, or when
+                ' the next layer could only be reached by runs tipping back into each other.
+                If packrunRatios.Keys.Count = 0 OrElse walkedPackrunIds.Count <= layerCount Then
                     Exit Do
                 End If
 
@@ -443,8 +457,8 @@ Public Class Calculator
                       New Tuple(Of Integer, Integer)(packedPackrunId, tippedPackrunId)}
 
         ' A pair is skipped only once both directions have been recorded; the first sighting
-        ' records just (tipped, packed). The list is cleared only in Calculate, so pairs seen for
-        ' one receipt still count for later receipts in the same run.
+        ' records just (tipped, packed). The list is cleared at the start of each walk, so pairs
+        ' seen for another receipt or tipped run do not count.
         If tuples.All(Function(t) _previousPackrunPairs.Contains(t)) Then
 
             'If all the tuples are contained by the previous pack run list, return true.

@@ -77,9 +77,18 @@ Public Class AverageFruitCountBrasaZaquashSub
 
     Private Sub PageFooter1_BeforePrint(sender As Object, e As PrintEventArgs) Handles PageFooter1.BeforePrint
 
-        ' With no rows every share is 0/0 and prints "NaN%", and the average below throws on
-        ' an empty table.
+        ' With no rows there is no share or average to show, so those cells are left blank.
         Dim numberOfRows = ReportData.Rows.Count   ' This is the denominator for calculating %'s
+        If numberOfRows = 0 Then
+            xrcCount9Percentage.Text = String.Empty
+            xrcCount8Percentage.Text = String.Empty
+            xrcCount7Percentage.Text = String.Empty
+            xrcCount6Percentage.Text = String.Empty
+            xrcCount5Percentage.Text = String.Empty
+            xrcCount4Percentage.Text = String.Empty
+            xrcAverageSize.Text = String.Empty
+            Exit Sub
+        End If
 
         ' Grade counts
         Dim count9 = From row In ReportData Where Convert.ToDouble(CDec(row("Weight"))) >= 1.06 AndAlso Convert.ToDouble(CDec(row("Weight"))) <= 1.18

@@ -135,13 +135,13 @@ Public Class BatchSummary
             Dim filter As New vw_BatchSummaryPackout.FilterArguments
             With filter
                 .BatchIds("=") = batches
-                ' On packout, the write-off exclusion is added only when a start date filter
+                ' On packout, the start date filters are added only when one
                 ' exists.
+                If excludeWriteOffs Then
+                    .AddParameter("", "PackStatusID", 6, "<>")
+                End If
                 If startDateFilter1 IsNot Nothing Then
                     .FilterParameters.Add(startDateFilter1)
-                    If excludeWriteOffs Then
-                        .AddParameter("", "PackStatusID", 6, "<>")
-                    End If
                     If startDateFilters.Count > 1 Then .FilterParameters.Add(startDateFilter2)
                 End If
             End With
@@ -225,8 +225,8 @@ Public Class BatchSummary
                 Dim totalWeightInReworkResult As Decimal = (From loopDr In _reworkedDt
                                                             Where CBool(loopDr("ReworkResultDescription") = reworkResult) AndAlso (Not Me.ShowBatchBreakdown OrElse CInt(loopDr("BatchId")) = batchId)
                                                             Select CDec(loopDr("Weight"))).Sum
-                ' Shares are grouped by rework result description, not by grade. They are limited
-                ' to the current chunk in the same way as packout.
+                ' Shares are grouped by rework result description, not by grade. They are recomputed
+                ' over all chunks after the loop in the same way as packout.
                 If totalWeightInReworkResult > 0 Then dr("Reworked") = (CDec(dr("Weight")) / totalWeightInReworkResult)
             Next
 
@@ -252,6 +252,22 @@ Public Class BatchSummary
                 reworkedDt = Me._reworkedDt.Clone
                 reworkedDt.Merge(Me._reworkedDt)
             End If
+        Next
+        For Each dr As DataRow In packedDt.Rows
+            Dim gradeCode = CStr(dr("GradeCode"))
+            Dim batchId = If(Me.ShowBatchBreakdown, CInt(dr("BatchId")), 0)
+            Dim totalWeightInGrade As Decimal = (From loopDr In packedDt
+                                              Where CBool(loopDr("GradeCode") = gradeCode) AndAlso (Not Me.ShowBatchBreakdown OrElse CInt(loopDr("BatchId")) = batchId)
+                                              Select CDec(loopDr("Weight"))).Sum
+            If totalWeightInGrade > 0 Then dr("Packout") = (CDec(dr("Weight")) / totalWeightInGrade)
+        Next
+        For Each dr As DataRow In reworkedDt.Rows
+            Dim reworkResult = CStr(dr("ReworkResultDescription"))
+            Dim batchId = If(Me.ShowBatchBreakdown, CInt(dr("BatchId")), 0)
+            Dim totalWeightInReworkResult As Decimal = (From loopDr In reworkedDt
+                                                        Where CBool(loopDr("ReworkResultDescription") = reworkResult) AndAlso (Not Me.ShowBatchBreakdown OrElse CInt(loopDr("BatchId")) = batchId)
+                                                        Select CDec(loopDr("Weight"))).Sum
+            If totalWeightInReworkResult > 0 Then dr("Reworked") = (CDec(dr("Weight")) / totalWeightInReworkResult)
         Next
         ' The BeforePrint handlers read these fields, so LoadReportData must run before printing.
         Me._packedDt = packedDt

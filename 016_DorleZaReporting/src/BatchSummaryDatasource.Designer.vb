@@ -42,6 +42,9 @@ Partial Public Class BatchSummaryDataSource
         If (Me.DetermineSchemaSerializationMode(info, context) = Global.System.Data.SchemaSerializationMode.IncludeSchema) Then
             Dim ds As Global.System.Data.DataSet = New Global.System.Data.DataSet()
             ds.ReadXmlSchema(New Global.System.Xml.XmlTextReader(New Global.System.IO.StringReader(strSchema)))
+            If (Not (ds.Tables("vw_BatchSummary")) Is Nothing) Then
+                MyBase.Tables.Add(New vw_BatchSummaryDataTable(ds.Tables("vw_BatchSummary")))
+            End If
             Me.DataSetName = ds.DataSetName
             Me.Prefix = ds.Prefix
             Me.Namespace = ds.Namespace
@@ -89,6 +92,7 @@ Partial Public Class BatchSummaryDataSource
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
     Protected Overrides Sub ReadXmlSerializable(ByVal reader As Global.System.Xml.XmlReader)
         If (Me.DetermineSchemaSerializationMode(reader) = Global.System.Data.SchemaSerializationMode.ExcludeSchema) Then
+            Me.ReadXml(reader)
             Me.InitVars(false)
             Dim schemaChangedHandler1 As Global.System.ComponentModel.CollectionChangeEventHandler = AddressOf Me.SchemaChanged
             AddHandler Me.Tables.CollectionChanged, schemaChangedHandler1
@@ -623,6 +627,8 @@ Partial Public Class BatchSummaryDataSource
         
         Public Event vw_BatchSummaryRowChanging As vw_BatchSummaryRowChangeEventHandler
         
+        Public Event vw_BatchSummaryRowChanged As vw_BatchSummaryRowChangeEventHandler
+        
         Public Event vw_BatchSummaryRowDeleting As vw_BatchSummaryRowChangeEventHandler
         
         Public Event vw_BatchSummaryRowDeleted As vw_BatchSummaryRowChangeEventHandler
@@ -754,6 +760,7 @@ Partial Public Class BatchSummaryDataSource
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Private Sub InitClass()
             Me.columnKey = New Global.System.Data.DataColumn("Key", GetType(Integer), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnKey.AutoIncrement = true
             MyBase.Columns.Add(Me.columnKey)
             Me.columnBusinessSiteID = New Global.System.Data.DataColumn("BusinessSiteID", GetType(Integer), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnBusinessSiteID)
@@ -867,6 +874,14 @@ Partial Public Class BatchSummaryDataSource
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Protected Overrides Sub OnRowChanged(ByVal e As Global.System.Data.DataRowChangeEventArgs)
             MyBase.OnRowChanged(e)
+            If (Not (Me.vw_BatchSummaryRowChangedEvent) Is Nothing) Then
+                RaiseEvent vw_BatchSummaryRowChanged(Me, New vw_BatchSummaryRowChangeEvent(CType(e.Row,vw_BatchSummaryRow), e.Action))
+            End If
+        End Sub
+        
+        <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+        Protected Overrides Sub OnRowChanging(ByVal e As Global.System.Data.DataRowChangeEventArgs)
+            MyBase.OnRowChanging(e)
             If (Not (Me.vw_BatchSummaryRowChangingEvent) Is Nothing) Then
                 RaiseEvent vw_BatchSummaryRowChanging(Me, New vw_BatchSummaryRowChangeEvent(CType(e.Row,vw_BatchSummaryRow), e.Action))
             End If

@@ -196,9 +196,9 @@ Partial Public Class BctiReportBraronor
             Dim address As EntityAddress = _paymentInvoice.Supplier.Entity.EntityAddresss.Where(Function(e) e.EntityAddressTypeId = invoiceAddressTypeId).FirstOrDefault
             If address IsNot Nothing Then
 
-                Dim streetNumberRoad As String = String.Format("{0} {1}", address.StreetNumber, address.StreetRoad)
+                Dim streetNumberRoad As String = String.Format("{0} {1}", address.StreetNumber, address.StreetRoad).Trim()
                 Dim suburb As String = address.Suburb
-                Dim cityTown As String = String.Format("{0} {1}", address.CityTown, address.PostalCode)
+                Dim cityTown As String = String.Format("{0} {1}", address.CityTown, address.PostalCode).Trim()
 
                 If Not String.IsNullOrEmpty(streetNumberRoad) Then
                     sb.Append(String.Format("{0}{1}", streetNumberRoad, vbCrLf))

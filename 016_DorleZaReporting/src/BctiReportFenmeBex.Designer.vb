@@ -734,7 +734,7 @@ Partial Public Class BctiReportFenmeBex
         Me.XrLabel25.SizeF = New System.Drawing.SizeF(197.1527!, 20.0!)
         Me.XrLabel25.StylePriority.UseTextAlignment = False
         XrSummary1.FormatString = "{0:c2}"
-        XrSummary1.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary1.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.XrLabel25.Summary = XrSummary1
         Me.XrLabel25.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
         '
@@ -793,7 +793,7 @@ Partial Public Class BctiReportFenmeBex
         Me.XrTableCell33.StylePriority.UsePadding = False
         Me.XrTableCell33.StylePriority.UseTextAlignment = False
         XrSummary2.FormatString = "{0:n2}"
-        XrSummary2.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary2.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.XrTableCell33.Summary = XrSummary2
         Me.XrTableCell33.TextAlignment = DevExpress.XtraPrinting.TextAlignment.BottomRight
         Me.XrTableCell33.Weight = 0.2670493227718486R
@@ -808,7 +808,7 @@ Partial Public Class BctiReportFenmeBex
         Me.XrTableCell34.StylePriority.UsePadding = False
         Me.XrTableCell34.StylePriority.UseTextAlignment = False
         XrSummary3.FormatString = "{0:n2}"
-        XrSummary3.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary3.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.XrTableCell34.Summary = XrSummary3
         Me.XrTableCell34.TextAlignment = DevExpress.XtraPrinting.TextAlignment.BottomRight
         Me.XrTableCell34.Weight = 0.30541038485872696R
@@ -834,7 +834,7 @@ Partial Public Class BctiReportFenmeBex
         Me.XrTableCell36.StylePriority.UsePadding = False
         Me.XrTableCell36.StylePriority.UseTextAlignment = False
         XrSummary4.FormatString = "{0:n2}"
-        XrSummary4.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary4.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.XrTableCell36.Summary = XrSummary4
         Me.XrTableCell36.TextAlignment = DevExpress.XtraPrinting.TextAlignment.BottomRight
         Me.XrTableCell36.Weight = 0.30706255810114336R
@@ -849,7 +849,7 @@ Partial Public Class BctiReportFenmeBex
         Me.XrTableCell37.StylePriority.UsePadding = False
         Me.XrTableCell37.StylePriority.UseTextAlignment = False
         XrSummary5.FormatString = "{0:n2}"
-        XrSummary5.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary5.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.XrTableCell37.Summary = XrSummary5
         Me.XrTableCell37.TextAlignment = DevExpress.XtraPrinting.TextAlignment.BottomRight
         Me.XrTableCell37.Weight = 0.3121270817309715R
@@ -875,7 +875,7 @@ Partial Public Class BctiReportFenmeBex
         Me.XrTableCell39.StylePriority.UsePadding = False
         Me.XrTableCell39.StylePriority.UseTextAlignment = False
         XrSummary6.FormatString = "{0:n2}"
-        XrSummary6.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary6.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.XrTableCell39.Summary = XrSummary6
         Me.XrTableCell39.TextAlignment = DevExpress.XtraPrinting.TextAlignment.BottomRight
         Me.XrTableCell39.Weight = 0.335246676295766R

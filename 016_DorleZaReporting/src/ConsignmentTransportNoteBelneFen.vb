@@ -137,9 +137,9 @@ Partial Public Class ConsignmentTransportNoteBelneFen
             End If
         End If
 
-        ' And does not short-circuit, so Order.Marketer is read even when UseMarketer is off or
-        ' MarketerId is 0.
-        If Registry.AppReg(_sysArgs).UseMarketer And currentDespatch.Order.MarketerId > 0 And currentDespatch.Order.Marketer.UseDetailsForDespatchDocuments Then
+        ' AndAlso short-circuits, so the marketer is only read when UseMarketer is on and the
+        ' despatch opened with a marketer.
+        If Registry.AppReg(_sysArgs).UseMarketer AndAlso selectedMarketer IsNot Nothing AndAlso selectedMarketer.UseDetailsForDespatchDocuments Then
             If currentDespatch.Order.Marketer.Logo IsNot Nothing Then
                 'Set company's logo
                 Dim marketerLogo As Image = ByteArrayToImage(currentDespatch.Order.Marketer.Logo)

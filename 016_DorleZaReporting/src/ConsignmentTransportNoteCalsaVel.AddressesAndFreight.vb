@@ -34,7 +34,7 @@ Partial Public Class ConsignmentTransportNoteCalsaVel
         '
         '------------------------------------------------------
 
-        If Registry.AppReg(_sysArgs).UseMarketer And despatch.Order.MarketerId > 0 And despatch.Order.Marketer.UseDetailsForDespatchDocuments Then
+        If Registry.AppReg(_sysArgs).UseMarketer AndAlso marketer IsNot Nothing AndAlso marketer.UseDetailsForDespatchDocuments Then
             ' A chosen marketer without a logo clears the picture box rather than falling back to
             ' the company logo.
             If despatch.Order.Marketer.Logo IsNot Nothing Then
@@ -74,31 +74,31 @@ Partial Public Class ConsignmentTransportNoteCalsaVel
         Dim sb As StringBuilder = New StringBuilder
         ' Empty parts are skipped, so no extra spaces appear and a line with no parts prints
         ' blank.
-        If Not String.IsNullOrEmpty(CStr(GetCurrentColumnValue("DestinationStreetNo"))) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(GetCurrentColumnValue("DestinationStreetNo"))) Then
             sb.Append(String.Format("{0} ", CStr(GetCurrentColumnValue("DestinationStreetNo"))))
         End If
 
-        If Not String.IsNullOrEmpty(CStr(GetCurrentColumnValue("DestinationRoad"))) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(GetCurrentColumnValue("DestinationRoad"))) Then
             sb.Append(String.Format("{0} ", CStr(GetCurrentColumnValue("DestinationRoad"))))
         End If
         ' GetAddressLine empties the builder, so the next line starts fresh while the same builder
         ' is reused.
         lineOne = GetAddressLine(sb)
 
-        If Not String.IsNullOrEmpty(CStr(GetCurrentColumnValue("DestinationSuburb"))) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(GetCurrentColumnValue("DestinationSuburb"))) Then
             sb.Append(String.Format("{0} ", CStr(GetCurrentColumnValue("DestinationSuburb"))))
         End If
-        If Not String.IsNullOrEmpty(CStr(GetCurrentColumnValue("DestinationPostCode"))) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(GetCurrentColumnValue("DestinationPostCode"))) Then
             sb.Append(String.Format("{0} ", CStr(GetCurrentColumnValue("DestinationPostCode"))))
         End If
         lineTwo = GetAddressLine(sb)
 
-        If Not String.IsNullOrEmpty(CStr(GetCurrentColumnValue("DestinationTown"))) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(GetCurrentColumnValue("DestinationTown"))) Then
             sb.Append(String.Format("{0} ", CStr(GetCurrentColumnValue("DestinationTown"))))
         End If
         lineThree = GetAddressLine(sb)
 
-        If Not String.IsNullOrEmpty(CStr(GetCurrentColumnValue("DestinationCountry"))) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(GetCurrentColumnValue("DestinationCountry"))) Then
             sb.Append(String.Format("{0} ", CStr(GetCurrentColumnValue("DestinationCountry"))))
         End If
         lineFour = GetAddressLine(sb)
@@ -119,29 +119,29 @@ Partial Public Class ConsignmentTransportNoteCalsaVel
         Dim lineThree As String = String.Empty
         Dim lineFour As String = String.Empty
         Dim sb As StringBuilder = New StringBuilder
-        If Not String.IsNullOrEmpty(CStr(GetCurrentColumnValue("SourceStreetNo"))) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(GetCurrentColumnValue("SourceStreetNo"))) Then
             sb.Append(String.Format("{0} ", CStr(GetCurrentColumnValue("SourceStreetNo"))))
         End If
 
-        If Not String.IsNullOrEmpty(CStr(GetCurrentColumnValue("SourceRoad"))) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(GetCurrentColumnValue("SourceRoad"))) Then
             sb.Append(String.Format("{0} ", CStr(GetCurrentColumnValue("SourceRoad"))))
         End If
         lineOne = GetAddressLine(sb)
 
-        If Not String.IsNullOrEmpty(CStr(GetCurrentColumnValue("SourceSuburb"))) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(GetCurrentColumnValue("SourceSuburb"))) Then
             sb.Append(String.Format("{0} ", CStr(GetCurrentColumnValue("SourceSuburb"))))
         End If
-        If Not String.IsNullOrEmpty(CStr(GetCurrentColumnValue("SourcePostCode"))) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(GetCurrentColumnValue("SourcePostCode"))) Then
             sb.Append(String.Format("{0} ", CStr(GetCurrentColumnValue("SourcePostCode"))))
         End If
         lineTwo = GetAddressLine(sb)
 
-        If Not String.IsNullOrEmpty(CStr(GetCurrentColumnValue("SourceTown"))) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(GetCurrentColumnValue("SourceTown"))) Then
             sb.Append(String.Format("{0} ", CStr(GetCurrentColumnValue("SourceTown"))))
         End If
         lineThree = GetAddressLine(sb)
 
-        If Not String.IsNullOrEmpty(CStr(GetCurrentColumnValue("SourceCountry"))) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(GetCurrentColumnValue("SourceCountry"))) Then
             sb.Append(String.Format("{0} ", CStr(GetCurrentColumnValue("SourceCountry"))))
         End If
         lineFour = GetAddressLine(sb)

@@ -96,7 +96,7 @@ Partial Public Class ConsignmentTransportNoteEvrenex
         ' it comes from the source facility, and last of all from the registry company logo. A
         ' chosen marketer or facility without a logo leaves the picture box empty instead of
         ' falling back.
-        If Registry.AppReg(_sysArgs).UseMarketer And sourceFacility.Order.MarketerId > 0 And sourceFacility.Order.Marketer.UseDetailsForDespatchDocuments Then
+        If Registry.AppReg(_sysArgs).UseMarketer AndAlso marketerForDespatch IsNot Nothing AndAlso marketerForDespatch.UseDetailsForDespatchDocuments Then
             If sourceFacility.Order.Marketer.Logo IsNot Nothing Then
                 Dim purchaserLogoImage As Image = ReportHelper.ByteArrayToImage(sourceFacility.Order.Marketer.Logo)
                 ReportHelper.SetPictureBoxImage(Me, pbCompanyLogo.Name, purchaserLogoImage)

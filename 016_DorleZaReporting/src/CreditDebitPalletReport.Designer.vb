@@ -145,7 +145,7 @@ Partial Class CreditDebitPalletReport
         Me.DetailXrTableRowFieldCellPalletNumber.StylePriority.UseFont = False
         Me.DetailXrTableRowFieldCellPalletNumber.StylePriority.UseTextAlignment = False
         Me.DetailXrTableRowFieldCellPalletNumber.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopLeft
-        Me.DetailXrTableRowFieldCellPalletNumber.TextFormatString = "{0:MM/d/yyyy}"
+        Me.DetailXrTableRowFieldCellPalletNumber.TextFormatString = "{0:MM/dd/yyyy}"
         Me.DetailXrTableRowFieldCellPalletNumber.Weight = 364.300256242186R
         '
         'DetailXrTableRowFieldCellVarietyDescription

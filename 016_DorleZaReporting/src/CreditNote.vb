@@ -78,7 +78,7 @@ Public Class CreditNote
 
     Private Sub ReportHeader_BeforePrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles ReportHeader.BeforePrint
         ' The address is taken from the first row only.
-        If DespatchDS IsNot Nothing And DespatchDS.Rows.Count > 0 Then
+        If DespatchDS IsNot Nothing AndAlso DespatchDS.Rows.Count > 0 Then
             Dim row = DespatchDS.Rows(0)
             Address = String.Format("{0}" & vbNewLine & "{1} {2}" & vbNewLine & "{3}" & vbNewLine & "{4}     {5}" & vbNewLine & "{6}",
                                   row("SourceDescription"), row("SourceStreetNo"), row("SourceRoad"), row("SourceSuburb"),
@@ -155,7 +155,7 @@ Public Class CreditNote
         ' rounds to 3.70. The rate then becomes 3.70 / 3 = 1.2333, which rounds to 1.23.
         drv("TotalPrice") = CType(drv("CreditRate"), Decimal) * CType(drv("Quantity"), Decimal)
         drv("TotalPrice") = Format(CType(drv("TotalPrice"), Decimal), "0.00")
-        drv("CreditRate") = CType(drv("TotalPrice"), Decimal) / CType(drv("Quantity"), Decimal)
+        If CType(drv("Quantity"), Decimal) <> 0 Then drv("CreditRate") = CType(drv("TotalPrice"), Decimal) / CType(drv("Quantity"), Decimal)
         drv("CreditRate") = Format(CType(drv("CreditRate"), Decimal), "0.00")
     End Sub
 

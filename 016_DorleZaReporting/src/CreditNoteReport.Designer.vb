@@ -862,7 +862,7 @@ Partial Class CreditNoteReport
         Me.XrTableCell32.StylePriority.UsePadding = False
         Me.XrTableCell32.StylePriority.UseTextAlignment = False
         XrSummary4.FormatString = "{0:#.00}"
-        XrSummary4.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary4.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.XrTableCell32.Summary = XrSummary4
         Me.XrTableCell32.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
         Me.XrTableCell32.Weight = 0.27843920711223382
@@ -940,7 +940,7 @@ Partial Class CreditNoteReport
         Me.lblGst.StylePriority.UsePadding = False
         Me.lblGst.StylePriority.UseTextAlignment = False
         XrSummary6.FormatString = "{0:$0.00}"
-        XrSummary6.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary6.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.lblGst.Summary = XrSummary6
         Me.lblGst.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
         Me.lblGst.Weight = 0.35349804886022795

@@ -77,30 +77,30 @@ Public Class CreditNoteReport
         Dim line3 As String = String.Empty
         Dim sb As New Text.StringBuilder()
 
-        If Not String.IsNullOrEmpty(Me.GetCurrentColumnValue("DestinationStreetNo")) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("DestinationStreetNo"))) Then
             sb.Append($"{CStr(Me.GetCurrentColumnValue("DestinationStreetNo"))} ")
         End If
 
-        If Not String.IsNullOrEmpty(Me.GetCurrentColumnValue("DestinationRoad")) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("DestinationRoad"))) Then
             sb.Append($"{CStr(Me.GetCurrentColumnValue("DestinationRoad"))} ")
         End If
         line1 = GetAddressLine(sb)
 
-        If Not String.IsNullOrEmpty(Me.GetCurrentColumnValue("DestinationSuburb")) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("DestinationSuburb"))) Then
             sb.Append($"{CStr(Me.GetCurrentColumnValue("DestinationSuburb"))} ")
         End If
-        If Not String.IsNullOrEmpty(Me.GetCurrentColumnValue("DestinationCity")) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("DestinationCity"))) Then
             sb.Append($"{CStr(Me.GetCurrentColumnValue("DestinationCity"))} ")
         End If
-        If Not String.IsNullOrEmpty(Me.GetCurrentColumnValue("DestinationPostCode")) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("DestinationPostCode"))) Then
             sb.Append($"{CStr(Me.GetCurrentColumnValue("DestinationPostCode"))} ")
         End If
         line2 = GetAddressLine(sb)
 
-        If Not String.IsNullOrEmpty(Me.GetCurrentColumnValue("DestinationRegion")) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("DestinationRegion"))) Then
             sb.Append($"{CStr(Me.GetCurrentColumnValue("DestinationRegion"))} ")
         End If
-        If Not String.IsNullOrEmpty(Me.GetCurrentColumnValue("DestinationCountry")) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("DestinationCountry"))) Then
             sb.Append($"{CStr(Me.GetCurrentColumnValue("DestinationCountry"))} ")
         End If
         line3 = GetAddressLine(sb)
@@ -117,30 +117,30 @@ Public Class CreditNoteReport
         Dim line3 As String = String.Empty
         Dim sb As New Text.StringBuilder()
 
-        If Not String.IsNullOrEmpty(Me.GetCurrentColumnValue("CustomerDeliveryStreetNo")) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("CustomerDeliveryStreetNo"))) Then
             sb.Append($"{CStr(Me.GetCurrentColumnValue("CustomerDeliveryStreetNo"))} ")
         End If
 
-        If Not String.IsNullOrEmpty(Me.GetCurrentColumnValue("CustomerDeliveryRoad")) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("CustomerDeliveryRoad"))) Then
             sb.Append($"{CStr(Me.GetCurrentColumnValue("CustomerDeliveryRoad"))} ")
         End If
         line1 = GetAddressLine(sb)
 
-        If Not String.IsNullOrEmpty(Me.GetCurrentColumnValue("CustomerDeliverySuburb")) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("CustomerDeliverySuburb"))) Then
             sb.Append($"{CStr(Me.GetCurrentColumnValue("CustomerDeliverySuburb"))} ")
         End If
-        If Not String.IsNullOrEmpty(Me.GetCurrentColumnValue("CustomerDeliveryCity")) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("CustomerDeliveryCity"))) Then
             sb.Append($"{CStr(Me.GetCurrentColumnValue("CustomerDeliveryCity"))} ")
         End If
-        If Not String.IsNullOrEmpty(Me.GetCurrentColumnValue("CustomerDeliveryPostCode")) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("CustomerDeliveryPostCode"))) Then
             sb.Append($"{CStr(Me.GetCurrentColumnValue("CustomerDeliveryPostCode"))} ")
         End If
         line2 = GetAddressLine(sb)
 
-        If Not String.IsNullOrEmpty(Me.GetCurrentColumnValue("CustomerDeliveryRegion")) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("CustomerDeliveryRegion"))) Then
             sb.Append($"{CStr(Me.GetCurrentColumnValue("CustomerDeliveryRegion"))} ")
         End If
-        If Not String.IsNullOrEmpty(Me.GetCurrentColumnValue("CustomerDeliveryCountry")) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("CustomerDeliveryCountry"))) Then
             sb.Append($"{CStr(Me.GetCurrentColumnValue("CustomerDeliveryCountry"))} ")
         End If
         line3 = GetAddressLine(sb)
@@ -273,9 +273,9 @@ Public Class CreditNoteReport
         Try
             Dim xrTable = CType(sender, XRTableCell)
             Dim totalPricIncGst As Decimal = CalculateChargeToCustomer()
-            ' The "#" pattern drops a leading zero, so 0.5 prints as "$.50", and 1234.5 prints as
-            ' "$1,234.50".
-            xrTable.Text = Format(totalPricIncGst, "$#,#.00")
+            ' A leading zero is kept, so 0.5 prints as "$0.50", and 1234.5 prints as
+            ' "$1,234.50". In forex mode no currency symbol is printed.
+            xrTable.Text = Format(totalPricIncGst, If(_useForex, "#,0.00", "$#,0.00"))
             If _useForex Then
                 xrTable.Summary.FormatString = "{0:0.00}"
             Else
@@ -297,7 +297,7 @@ Public Class CreditNoteReport
             reportCtrls.Add("lblOrganisationAbnNumber", .AbnNumber)
             reportCtrls.Add("lblOrganisationGstNumber", .GstNumber)
 
-            Dim lines = .ReportAddress.Split(ControlChars.CrLf).ToList()
+            Dim lines = .ReportAddress.Split({ControlChars.CrLf}, StringSplitOptions.None).ToList()
             ' Only the first three address lines are used. A one-line address fills lblOrgAddress1
             ' alone.
             Dim reportAddLines As Integer = Math.Min(lines.Count - 1, 2) '0 to 2

@@ -36,8 +36,9 @@ Public Class CustomPalletCardReportFormatFactory
                 Using ms As New MemoryStream
                     ' The parameterless constructor is used because only the layout is
                     ' serialized, and no system arguments or card format are needed for that.
-                    Dim rep As New TalveVikPalletCard
-                    rep.SaveLayout(ms)
+                    Using rep As New TalveVikPalletCard
+                        rep.SaveLayout(ms)
+                    End Using
                     ' ToArray copies the whole stream whatever its position, so the stream
                     ' does not need rewinding after SaveLayout.
                     CustomPalletCardFormatLayout = Convert.ToBase64String(ms.ToArray())
@@ -48,16 +49,18 @@ Public Class CustomPalletCardReportFormatFactory
             Case BusinessObjects.CustomPalletCardReportFormat.CustomPalletCardReportFormatIndex.SelriVelOverflowAllowed, BusinessObjects.CustomPalletCardReportFormat.CustomPalletCardReportFormatIndex.SelriVelOverflowNotAllowed
 
                 Using ms As New MemoryStream
-                    Dim rep As New SelriVelPalletCard
-                    rep.SaveLayout(ms)
+                    Using rep As New SelriVelPalletCard
+                        rep.SaveLayout(ms)
+                    End Using
                     CustomPalletCardFormatLayout = Convert.ToBase64String(ms.ToArray())
                 End Using
 
             Case BusinessObjects.CustomPalletCardReportFormat.CustomPalletCardReportFormatIndex.DisplayWithPacks
 
                 Using ms As New MemoryStream
-                    Dim rep As New FullWithPacksPalletCard
-                    rep.SaveLayout(ms)
+                    Using rep As New FullWithPacksPalletCard
+                        rep.SaveLayout(ms)
+                    End Using
                     CustomPalletCardFormatLayout = Convert.ToBase64String(ms.ToArray())
                 End Using
 

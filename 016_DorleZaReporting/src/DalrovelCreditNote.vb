@@ -52,7 +52,10 @@ Public Class DalrovelCreditNote
         ' product code then description, give the same product from different invoices separate
         ' lines, e.g. "Invoice No. 1042: Apples".
         For Each row As DataRow In creditNote.Rows
-            row("InternalProductDescription") = String.Format("Invoice No. {0}: {1}", row("OrderNumber"), row("InternalProductDescription"))
+            Dim prefix As String = String.Format("Invoice No. {0}: ", row("OrderNumber"))
+            If Not row("InternalProductDescription").ToString().StartsWith(prefix, StringComparison.Ordinal) Then
+                row("InternalProductDescription") = String.Format("Invoice No. {0}: {1}", row("OrderNumber"), row("InternalProductDescription"))
+            End If
         Next
         DataSource = creditNote
     End Sub

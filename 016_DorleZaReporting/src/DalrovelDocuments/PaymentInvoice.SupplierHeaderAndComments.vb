@@ -15,7 +15,7 @@ Partial Public Class PaymentInvoice
     ''' </summary>
     Private Sub GroupHeader2_BeforePrint(sender As Object, e As System.Drawing.Printing.PrintEventArgs) Handles GroupHeader2.BeforePrint
 
-        ' Used only by the facility address filter below.
+        ' Used by the supplier and facility address filters below.
         Dim physicalAddressTypeId As Integer = Registry.AppReg(_sysArgs, Nothing).PhysicalAddressTypeId
 
         Dim suppSource As New Supplier(_sysArgs)
@@ -36,6 +36,7 @@ Partial Public Class PaymentInvoice
                 Next
                 cellSupplierABN.Text = "ABN: " & suppSource.Entity.GstRegistrationNo
                 Dim physicalAddress = (From ea As EntityAddress In suppSource.Entity.EntityAddresss
+                                       Where ea.EntityAddressTypeId = physicalAddressTypeId
                                       ).FirstOrDefault
                 If physicalAddress IsNot Nothing Then
                     cellSupplierAddressLine1.Text = physicalAddress.StreetNumber

@@ -55,7 +55,8 @@ Partial Public Class DalrovelSalesInvoice
 
 
     Private ReadOnly _sysArgs As Torvovia.Interfaces.ISystemArguments
-    Private ReadOnly _gstPercent As Decimal
+    Private _gstPercent As Decimal
+    Private _gstDate As Date?
 #Region "Constructor"
     Public Sub New(sysArgs As Torvovia.Interfaces.ISystemArguments)
         InitializeComponent()
@@ -68,8 +69,8 @@ Partial Public Class DalrovelSalesInvoice
             'load the GST for date of invoice
             Dim gst As New GSTRate(_sysArgs)
             Dim fa As New GSTRate.FilterArguments
-            ' The rate picked is the one whose start/end period straddles the moment the report is
-            ' built, not the invoice's own date.
+            ' This is only a starting rate; each line reloads the rate valid on the invoice's own
+            ' date before it is used.
             fa.StartDate("<") = Now
             fa.EndDate(">") = Now
             Dim mr = gst.OpenRecordByFilterArguments(fa)
@@ -91,9 +92,24 @@ Partial Public Class DalrovelSalesInvoice
         ReportHelper.SetOrganisationDetails(_sysArgs, Me) 'sets FULL tab org details
     End Sub
 
+    Private Sub ResetTotals_BeforePrint(sender As Object, e As PrintEventArgs) Handles Me.BeforePrint
+        _valueTotal = 0
+        _gstTotal = 0
+    End Sub
+
+    Private Sub LoadGstPercent(invDate As Date)
+        If _gstDate.HasValue AndAlso _gstDate.Value = invDate Then Return
+        _gstDate = invDate
+        _gstPercent = 0
+        If AppReg(_sysArgs).GSTMode = DorleZa.Interfaces.EnumGSTMode.eNoGST Then Return
+        ' Both period bounds are inclusive, so an invoice dated on the first day of a rate
+        ' period gets that period's rate.
+        _gstPercent = GSTRate.GetGSTRate(invDate, _sysArgs)
+    End Sub
+
     ''' <summary>
-    ''' These totals only ever grow. They cover every row printed by this report instance and are
-    ''' shown in the footer.
+    ''' These totals are cleared each time the document is generated. They cover every row printed
+    ''' in that generation and are shown in the footer.
     ''' </summary>
     Private _valueTotal As Decimal
     Private _gstTotal As Decimal
@@ -131,6 +147,7 @@ Partial Public Class DalrovelSalesInvoice
         ' percent rate GST adds 2.50 for 27.50.
         Dim val = CDec(GetCurrentColumnValue("Quantity")) * CDec(GetCurrentColumnValue("PricePerUnit"))
         Dim gst = 0D
+        LoadGstPercent(CDate(GetCurrentColumnValue("SalesInvoiceDate")))
         If CBool(GetCurrentColumnValue("GSTApplicable")) Then
             lblGSTPercent.Text = String.Format("{0}", _gstPercent)
             ' _gstPercent holds a percentage, hence the division by 100.

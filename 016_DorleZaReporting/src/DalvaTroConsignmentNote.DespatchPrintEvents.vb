@@ -111,6 +111,9 @@ Partial Public Class DalvaTroConsignmentNote
                 lblPalletInd2.Text = ""
             End If
             pi1 = Nothing
+        Else
+            lblPalletInd1.Text = ""
+            lblPalletInd2.Text = ""
         End If
     End Sub
 

@@ -74,27 +74,27 @@ Public Class DebitNoteReport
     Private Sub SetSourceAddressDetails()
         Dim addr1 As String = String.Empty, addr2 As String = String.Empty, addr3 As String = String.Empty
         Dim builder As New System.Text.StringBuilder
-        If Not String.IsNullOrEmpty(Me.GetCurrentColumnValue("SourceStreetNo")) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("SourceStreetNo"))) Then
             builder.Append(String.Format("{0} ", CStr(Me.GetCurrentColumnValue("SourceStreetNo"))))
         End If
-        If Not String.IsNullOrEmpty(Me.GetCurrentColumnValue("SourceRoad")) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("SourceRoad"))) Then
             builder.Append(String.Format("{0} ", CStr(Me.GetCurrentColumnValue("SourceRoad"))))
         End If
         addr1 = GetAddressLine(builder)
-        If Not String.IsNullOrEmpty(Me.GetCurrentColumnValue("SourceSuburb")) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("SourceSuburb"))) Then
             builder.Append(String.Format("{0} ", CStr(Me.GetCurrentColumnValue("SourceSuburb"))))
         End If
-        If Not String.IsNullOrEmpty(Me.GetCurrentColumnValue("SourceCity")) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("SourceCity"))) Then
             builder.Append(String.Format("{0} ", CStr(Me.GetCurrentColumnValue("SourceCity"))))
         End If
-        If Not String.IsNullOrEmpty(Me.GetCurrentColumnValue("SourcePostCode")) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("SourcePostCode"))) Then
             builder.Append(String.Format("{0} ", CStr(Me.GetCurrentColumnValue("SourcePostCode"))))
         End If
         addr2 = GetAddressLine(builder)
-        If Not String.IsNullOrEmpty(Me.GetCurrentColumnValue("SourceRegion")) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("SourceRegion"))) Then
             builder.Append(String.Format("{0} ", CStr(Me.GetCurrentColumnValue("SourceRegion"))))
         End If
-        If Not String.IsNullOrEmpty(Me.GetCurrentColumnValue("SourceCountry")) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("SourceCountry"))) Then
             builder.Append(String.Format("{0} ", CStr(Me.GetCurrentColumnValue("SourceCountry"))))
         End If
         addr3 = GetAddressLine(builder)

@@ -307,7 +307,7 @@ Partial Class DebitSummaryReport
         '
         'XrCheckBox1
         '
-        Me.XrCheckBox1.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("CheckState", Nothing, "vw_CreditSummaryReport.Priced")})
+        Me.XrCheckBox1.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("CheckState", Nothing, "vw_DebitSummaryReport.Priced")})
         Me.XrCheckBox1.LocationFloat = New DevExpress.Utils.PointFloat(16.99997!, 0.0!)
         Me.XrCheckBox1.Name = "XrCheckBox1"
         Me.XrCheckBox1.SizeF = New System.Drawing.SizeF(15.1355!, 21.25!)

@@ -81,7 +81,7 @@ Public Class DebitSummaryReport
                 ' formatted first in the same footer.
                 txtTotalIncGST.Text = Format(_currentTotal + CDec(txtTotalGST.Text), "0.00")
             Else
-                txtTotalIncGST.Text = Format(_currentTotal + CDec(txtTotalGST.Text), "$0.00")
+                txtTotalIncGST.Text = Format(_currentTotal + CDec(txtTotalGST.Text.Replace("$", "")), "$0.00")
             End If
             _currentTotal = 0
             txtTotalIncGST.Visible = (DorleZa.BusinessObjects.Registry.AppReg(mSysArgs).GSTMode <> 3)

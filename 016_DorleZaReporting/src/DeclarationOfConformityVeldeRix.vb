@@ -59,7 +59,7 @@ Public Class DeclarationOfConformityVeldeRix
             ' Blank and repeated declarations are skipped, so rows sharing a declaration list it
             ' once. The list is a field, so each footer print adds to what earlier pages
             ' collected.
-            If Not String.IsNullOrEmpty(row("AdditionalDeclaration")) AndAlso Not _additionalDeclarations.Contains(row("AdditionalDeclaration")) Then
+            If Not IsDBNull(row("AdditionalDeclaration")) AndAlso Not String.IsNullOrEmpty(row("AdditionalDeclaration")) AndAlso Not _additionalDeclarations.Contains(row("AdditionalDeclaration")) Then
                 _additionalDeclarations.Add(row("AdditionalDeclaration"))
             End If
         Next
@@ -169,7 +169,7 @@ Public Class DeclarationOfConformityVeldeRix
 
     Private Sub lblIdentifierText_BeforePrint(sender As Object, e As PrintEventArgs) Handles lblIdentifierText.BeforePrint
         If Not showIdentifier Then
-            lblIdentifier.Visible = False
+            lblIdentifierText.Visible = False
             Return
         End If
         lblIdentifierText.Text = Registry.AppReg(mSysArgs).VeldeRixExportIdentifier

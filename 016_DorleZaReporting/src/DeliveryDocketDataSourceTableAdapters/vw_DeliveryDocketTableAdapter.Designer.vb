@@ -306,7 +306,7 @@ Namespace DeliveryDocketDataSourceTableAdapters
                 " TCEs, SubVarietyCode, TieredProductDescription, TieredProductCode, ExportPermit"& _ 
                 "Number, OrderedQuantity, PaymentTerms, TraderCode, TraderDescription, BillofLadi"& _ 
                 "ngComments, TransportTemp, FreightCustomerNumber, DeliveryNote, FreightChargeCod"& _ 
-                "e FROM dbo.vw_DeliveryDocket"
+                "e, OrderUnitTypeCode FROM dbo.vw_DeliveryDocket"
             Me._commandCollection(0).CommandType = Global.System.Data.CommandType.Text
         End Sub
         

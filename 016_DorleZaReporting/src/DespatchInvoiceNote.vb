@@ -171,7 +171,7 @@ Partial Public Class DespatchInvoiceNote
 
             ' The care-of line is joined into the format text itself, and only when it is not
             ' empty.
-            Dim careof As String = If(drCurrent("CareOf") <> "", drCurrent("CareOf") & vbCrLf, "")
+            Dim careof As String = If(Not IsDBNull(drCurrent("CareOf")) AndAlso drCurrent("CareOf") <> "", drCurrent("CareOf") & vbCrLf, "")
 
             Dim sFormat As String = "{0}" & vbCrLf & careof &
                                     "{1} {2}" & vbCrLf &
@@ -253,10 +253,14 @@ Partial Public Class DespatchInvoiceNote
             ' Amount is rebuilt from PricePerUnit and PackCount and rounded to cents, then the
             ' price is worked back from that rounded Amount. For example, 1.333 × 3 gives 4.00,
             ' and 4.00 / 3 prints as 1.33.
-            drView.Item("Amount") = CDec(drView.Item("PricePerUnit")) * CDec(drView.Item("PackCount"))
-            drView.Item("Amount") = Format(CDec(drView.Item("Amount")), "0.00")
-            drView.Item("PricePerUnit") = CDec(drView.Item("Amount")) / CDec(drView.Item("PackCount"))
-            drView.Item("PricePerUnit") = Format(CDec(drView.Item("PricePerUnit")), "0.00")
+            If Not IsDBNull(drView.Item("PricePerUnit")) AndAlso Not IsDBNull(drView.Item("PackCount")) Then
+                drView.Item("Amount") = CDec(drView.Item("PricePerUnit")) * CDec(drView.Item("PackCount"))
+                drView.Item("Amount") = Format(CDec(drView.Item("Amount")), "0.00")
+                If CDec(drView.Item("PackCount")) <> 0 Then
+                    drView.Item("PricePerUnit") = CDec(drView.Item("Amount")) / CDec(drView.Item("PackCount"))
+                    drView.Item("PricePerUnit") = Format(CDec(drView.Item("PricePerUnit")), "0.00")
+                End If
+            End If
         End If
 
     End Sub

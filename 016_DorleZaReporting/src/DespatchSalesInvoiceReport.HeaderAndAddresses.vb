@@ -94,7 +94,7 @@ Partial Public Class DespatchSalesInvoiceReport
 
     ''' <summary>
     ''' Loads the despatch and fills the invoice number, logo, consignment and date cells. Any
-    ''' exception silently ends the remaining steps, leaving the cells that follow as designed.
+    ''' exception is logged and ends the remaining steps, leaving the cells that follow as designed.
     ''' </summary>
     Private Sub SetOrganisationDetails()
         Try
@@ -155,7 +155,7 @@ Partial Public Class DespatchSalesInvoiceReport
             ReportHelper.SetMarketerDetails(_sysArgs, Me, _marketer)
 
         Catch ex As Exception
-
+            _sysArgs.LogError(ex)
         End Try
 
     End Sub
@@ -226,55 +226,55 @@ Partial Public Class DespatchSalesInvoiceReport
                 ' despatch row need not be the row current when the header prints.
                 Dim rows As EnumerableRowCollection(Of DataRow) = CType(Me.DataSource, DataTable).AsEnumerable()
                 ' If no row is flagged PrimaryDespatch, CopyToDataTable throws, and the catch
-                ' leaves all three destination labels unset.
+                ' logs the error and leaves all three destination labels unset.
                 Dim primaryRows As DataTable = rows.Where(Function(w) CBool(w("PrimaryDespatch"))).CopyToDataTable()
-                If Not String.IsNullOrEmpty(CStr(primaryRows.AsEnumerable().ElementAtOrDefault(0)("DestinationStreetNo"))) Then
+                If Not String.IsNullOrEmpty(Convert.ToString(primaryRows.AsEnumerable().ElementAtOrDefault(0)("DestinationStreetNo"))) Then
                     builder.Append(String.Format("{0} ", CStr(primaryRows.AsEnumerable().ElementAtOrDefault(0)("DestinationStreetNo"))))
                 End If
-                If Not String.IsNullOrEmpty(CStr(primaryRows.AsEnumerable().ElementAtOrDefault(0)("DestinationRoad"))) Then
+                If Not String.IsNullOrEmpty(Convert.ToString(primaryRows.AsEnumerable().ElementAtOrDefault(0)("DestinationRoad"))) Then
                     builder.Append(String.Format("{0} ", CStr(primaryRows.AsEnumerable().ElementAtOrDefault(0)("DestinationRoad"))))
                 End If
                 line1 = GetAddressLine(builder)
-                If Not String.IsNullOrEmpty(CStr(primaryRows.AsEnumerable().ElementAtOrDefault(0)("DestinationSuburb"))) Then
+                If Not String.IsNullOrEmpty(Convert.ToString(primaryRows.AsEnumerable().ElementAtOrDefault(0)("DestinationSuburb"))) Then
                     builder.Append(String.Format("{0} ", CStr(primaryRows.AsEnumerable().ElementAtOrDefault(0)("DestinationSuburb"))))
                 End If
-                If Not String.IsNullOrEmpty(CStr(primaryRows.AsEnumerable().ElementAtOrDefault(0)("DestinationCity"))) Then
+                If Not String.IsNullOrEmpty(Convert.ToString(primaryRows.AsEnumerable().ElementAtOrDefault(0)("DestinationCity"))) Then
                     builder.Append(String.Format("{0} ", primaryRows.AsEnumerable().ElementAtOrDefault(0)("DestinationCity")))
                 End If
-                If Not String.IsNullOrEmpty(CStr(primaryRows.AsEnumerable().ElementAtOrDefault(0)("DestinationPostCode"))) Then
+                If Not String.IsNullOrEmpty(Convert.ToString(primaryRows.AsEnumerable().ElementAtOrDefault(0)("DestinationPostCode"))) Then
                     builder.Append(String.Format("{0} ", CStr(primaryRows.AsEnumerable().ElementAtOrDefault(0)("DestinationPostCode"))))
                 End If
                 line2 = GetAddressLine(builder)
-                If Not String.IsNullOrEmpty(CStr(primaryRows.AsEnumerable().ElementAtOrDefault(0)("DestinationRegion"))) Then
+                If Not String.IsNullOrEmpty(Convert.ToString(primaryRows.AsEnumerable().ElementAtOrDefault(0)("DestinationRegion"))) Then
                     builder.Append(String.Format("{0} ", primaryRows.AsEnumerable().ElementAtOrDefault(0)("DestinationRegion")))
                 End If
-                If Not String.IsNullOrEmpty(CStr(primaryRows.AsEnumerable().ElementAtOrDefault(0)("DestinationCountry"))) Then
+                If Not String.IsNullOrEmpty(Convert.ToString(primaryRows.AsEnumerable().ElementAtOrDefault(0)("DestinationCountry"))) Then
                     builder.Append(String.Format("{0} ", CStr(primaryRows.AsEnumerable().ElementAtOrDefault(0)("DestinationCountry"))))
                 End If
                 line3 = GetAddressLine(builder)
             Else
                 ' In the report header this reads the row current when the header prints.
-                If Not String.IsNullOrEmpty(CStr(Me.GetCurrentColumnValue("DestinationStreetNo"))) Then
+                If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("DestinationStreetNo"))) Then
                     builder.Append(String.Format("{0} ", CStr(Me.GetCurrentColumnValue("DestinationStreetNo"))))
                 End If
-                If Not String.IsNullOrEmpty(CStr(Me.GetCurrentColumnValue("DestinationRoad"))) Then
+                If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("DestinationRoad"))) Then
                     builder.Append(String.Format("{0} ", CStr(Me.GetCurrentColumnValue("DestinationRoad"))))
                 End If
                 line1 = GetAddressLine(builder)
-                If Not String.IsNullOrEmpty(CStr(Me.GetCurrentColumnValue("DestinationSuburb"))) Then
+                If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("DestinationSuburb"))) Then
                     builder.Append(String.Format("{0} ", CStr(Me.GetCurrentColumnValue("DestinationSuburb"))))
                 End If
-                If Not String.IsNullOrEmpty(CStr(Me.GetCurrentColumnValue("DestinationCity"))) Then
+                If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("DestinationCity"))) Then
                     builder.Append(String.Format("{0} ", CStr(Me.GetCurrentColumnValue("DestinationCity"))))
                 End If
-                If Not String.IsNullOrEmpty(CStr(Me.GetCurrentColumnValue("DestinationPostCode"))) Then
+                If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("DestinationPostCode"))) Then
                     builder.Append(String.Format("{0} ", CStr(Me.GetCurrentColumnValue("DestinationPostCode"))))
                 End If
                 line2 = GetAddressLine(builder)
-                If Not String.IsNullOrEmpty(CStr(Me.GetCurrentColumnValue("DestinationRegion"))) Then
+                If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("DestinationRegion"))) Then
                     builder.Append(String.Format("{0} ", CStr(Me.GetCurrentColumnValue("DestinationRegion"))))
                 End If
-                If Not String.IsNullOrEmpty(CStr(Me.GetCurrentColumnValue("DestinationCountry"))) Then
+                If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("DestinationCountry"))) Then
                     builder.Append(String.Format("{0} ", CStr(Me.GetCurrentColumnValue("DestinationCountry"))))
                 End If
                 line3 = GetAddressLine(builder)
@@ -284,7 +284,7 @@ Partial Public Class DespatchSalesInvoiceReport
             ReportHelper.SetLabelText(Me, lblDestinationAddress2.Name, line2)
             ReportHelper.SetLabelText(Me, lblDestinationAddress3.Name, line3)
         Catch ex As Exception
-
+            _sysArgs.LogError(ex)
         End Try
     End Sub
 
@@ -294,29 +294,28 @@ Partial Public Class DespatchSalesInvoiceReport
         Dim line3 As String = String.Empty
         Dim builder As New StringBuilder()
         Try
-            ' CStr throws on a DBNull column, and the catch then leaves all three source labels
-            ' unset.
-            If Not String.IsNullOrEmpty(CStr(Me.GetCurrentColumnValue("SourceStreetNo"))) Then
+            ' Convert.ToString turns a DBNull column into an empty string, which is skipped.
+            If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("SourceStreetNo"))) Then
                 builder.Append(String.Format("{0} ", CStr(Me.GetCurrentColumnValue("SourceStreetNo"))))
             End If
-            If Not String.IsNullOrEmpty(CStr(Me.GetCurrentColumnValue("SourceRoad"))) Then
+            If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("SourceRoad"))) Then
                 builder.Append(String.Format("{0} ", CStr(Me.GetCurrentColumnValue("SourceRoad"))))
             End If
             line1 = GetAddressLine(builder)
-            If Not String.IsNullOrEmpty(CStr(Me.GetCurrentColumnValue("SourceSuburb"))) Then
+            If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("SourceSuburb"))) Then
                 builder.Append(String.Format("{0} ", CStr(Me.GetCurrentColumnValue("SourceSuburb"))))
             End If
-            If Not String.IsNullOrEmpty(CStr(Me.GetCurrentColumnValue("SourceCity"))) Then
+            If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("SourceCity"))) Then
                 builder.Append(String.Format("{0} ", CStr(Me.GetCurrentColumnValue("SourceCity"))))
             End If
-            If Not String.IsNullOrEmpty(CStr(Me.GetCurrentColumnValue("SourcePostCode"))) Then
+            If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("SourcePostCode"))) Then
                 builder.Append(String.Format("{0} ", CStr(Me.GetCurrentColumnValue("SourcePostCode"))))
             End If
             line2 = GetAddressLine(builder)
-            If Not String.IsNullOrEmpty(CStr(Me.GetCurrentColumnValue("SourceRegion"))) Then
+            If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("SourceRegion"))) Then
                 builder.Append(String.Format("{0} ", CStr(Me.GetCurrentColumnValue("SourceRegion"))))
             End If
-            If Not String.IsNullOrEmpty(CStr(Me.GetCurrentColumnValue("SourceCountry"))) Then
+            If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("SourceCountry"))) Then
                 builder.Append(String.Format("{0} ", CStr(Me.GetCurrentColumnValue("SourceCountry"))))
             End If
             line3 = GetAddressLine(builder)

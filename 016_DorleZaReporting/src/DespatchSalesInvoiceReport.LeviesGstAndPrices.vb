@@ -52,7 +52,7 @@ Partial Public Class DespatchSalesInvoiceReport
         Else
             lblLevyValue.Text = String.Format("{0:c2}", totalLevy)
         End If
-        If totalLevy > 0 Then
+        If totalLevy = 0 Then
             xrtTotals.Rows.Remove(xrtrLevies)
         End If
         Return totalLevy
@@ -96,7 +96,7 @@ Partial Public Class DespatchSalesInvoiceReport
             End If
         End If
 
-        If Not String.IsNullOrEmpty(bankDetails) Then
+        If Not String.IsNullOrEmpty(bankDetails) AndAlso Not lblFooterText.Text.EndsWith(bankDetails) Then
             lblFooterText.Text += vbCrLf + vbCrLf + vbCrLf
             lblFooterText.Text += bankDetails
         End If

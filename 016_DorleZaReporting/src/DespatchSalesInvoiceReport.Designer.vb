@@ -1291,7 +1291,7 @@ Partial Class DespatchSalesInvoiceReport
       Me.lblTotalQuantity.StylePriority.UsePadding = False
       Me.lblTotalQuantity.StylePriority.UseTextAlignment = False
       XrSummary1.FormatString = "{0:#.000}"
-      XrSummary1.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+      XrSummary1.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
       Me.lblTotalQuantity.Summary = XrSummary1
       Me.lblTotalQuantity.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
       Me.lblTotalQuantity.Weight = 0.2907244388655782R

@@ -320,7 +320,7 @@ Partial Public Class ExportConsignmentTransportNoteCalsaVel
             ' Only the even positions of the split address are appended, so with five parts, parts
             ' 0, 2 and 4 appear on the note. The step of 2 skips the odd entries that the split
             ' leaves between address lines.
-            For index As Integer = 0 To Math.Max(formattedAddress.Count - 1, 2) Step 2
+            For index As Integer = 0 To formattedAddress.Count - 1 Step 2
                 ' Text is appended to whatever the label already holds, so running this more than
                 ' once repeats the address.
                 lblOrgAddress.Text += String.Format("{0} ", formattedAddress(index))

@@ -219,7 +219,7 @@ Partial Class ExportStandard
         'XrBarCode2
         '
         Me.XrBarCode2.Alignment = DevExpress.XtraPrinting.TextAlignment.TopCenter
-        Me.XrBarCode2.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("Text", Nothing, "SimpleTabledsTable.PackNumber")})
+        Me.XrBarCode2.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("Text", Nothing, "ExportLabelDsTable.PackNumber")})
         Me.XrBarCode2.Dpi = 254.0!
         Me.XrBarCode2.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.XrBarCode2.LocationFloat = New DevExpress.Utils.PointFloat(73.6247!, 612.9167!)

@@ -717,7 +717,7 @@ Partial Class FreightLegInvoiceReport
         Me.lblSubTotal.Name = "lblSubTotal"
         Me.lblSubTotal.StylePriority.UseTextAlignment = False
         XrSummary1.FormatString = "{0:$0.00}"
-        XrSummary1.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary1.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.lblSubTotal.Summary = XrSummary1
         Me.lblSubTotal.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopRight
         Me.lblSubTotal.Weight = 0.6898968505859375R
@@ -745,7 +745,7 @@ Partial Class FreightLegInvoiceReport
         Me.lblFaf.Name = "lblFaf"
         Me.lblFaf.StylePriority.UseTextAlignment = False
         XrSummary2.FormatString = "{0:$0.00}"
-        XrSummary2.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary2.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.lblFaf.Summary = XrSummary2
         Me.lblFaf.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopRight
         Me.lblFaf.Weight = 0.6898968505859375R
@@ -773,7 +773,7 @@ Partial Class FreightLegInvoiceReport
         Me.lblGst.Name = "lblGst"
         Me.lblGst.StylePriority.UseTextAlignment = False
         XrSummary3.FormatString = "{0:$0.00}"
-        XrSummary3.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary3.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.lblGst.Summary = XrSummary3
         Me.lblGst.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopRight
         Me.lblGst.Weight = 0.6898968505859375R
@@ -824,7 +824,7 @@ Partial Class FreightLegInvoiceReport
         Me.lblTotal.Name = "lblTotal"
         Me.lblTotal.StylePriority.UseTextAlignment = False
         XrSummary4.FormatString = "{0:$0.00}"
-        XrSummary4.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary4.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.lblTotal.Summary = XrSummary4
         Me.lblTotal.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopRight
         Me.lblTotal.Weight = 0.6898968505859375R

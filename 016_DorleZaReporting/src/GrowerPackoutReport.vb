@@ -33,10 +33,12 @@ Partial Public Class GrowerPackoutReport
     Private Sub GroupHeader1_BeforePrint(sender As Object, e As PrintEventArgs) Handles GroupHeader1.BeforePrint
         Dim dsInwards As New DataTable
         Dim nEntityAddressID As Integer
-        ' A null address ID leaves the label's previous text.
+        ' A null address ID clears the label.
         If Not IsDBNull(GetCurrentColumnValue("EntityAddressID")) Then
             nEntityAddressID = CInt(GetCurrentColumnValue("EntityAddressID"))
             lblEntityAddress.Text = FormattedAddress(nEntityAddressID)
+        Else
+            lblEntityAddress.Text = String.Empty
         End If
 
         mPackrunID = CInt(GetCurrentColumnValue("PackrunId"))

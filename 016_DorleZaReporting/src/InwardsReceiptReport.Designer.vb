@@ -518,7 +518,7 @@ Partial Class InwardsReceiptReport
         Me.XrTableCell33.StylePriority.UseFont = False
         Me.XrTableCell33.StylePriority.UseTextAlignment = False
         XrSummary4.FormatString = "{0:#,#}"
-        XrSummary4.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary4.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.XrTableCell33.Summary = XrSummary4
         Me.XrTableCell33.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopRight
         Me.XrTableCell33.Weight = 0.23750900540495523R
@@ -531,7 +531,7 @@ Partial Class InwardsReceiptReport
         Me.XrTableCell35.StylePriority.UseFont = False
         Me.XrTableCell35.StylePriority.UseTextAlignment = False
         XrSummary5.FormatString = "{0:#.00}"
-        XrSummary5.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary5.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.XrTableCell35.Summary = XrSummary5
         Me.XrTableCell35.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopRight
         Me.XrTableCell35.Weight = 0.3419145394087951R

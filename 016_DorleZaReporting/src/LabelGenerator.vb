@@ -17,11 +17,12 @@ Public Class LabelGenerator
     Private WithEvents _dbTrans As System.Data.Common.DbTransaction
     Private Delegate Sub CreateLabelDelegate(packsList As IEnumerable(Of Integer), printer As Printer, sysargs As ISystemArguments, reworkRunId As Integer, labelType As LabelType, customerGroupId As Integer, despatchId As Integer, overrideValues As LabelPrintOverrideValues, copyQuantity As Integer)
     ''' <summary>
-    ''' Shared by every instance and thread. It is set just before a print and put back to 0 in
+    ''' Shared by every instance, with one value per thread. It is set just before a print and put back to 0 in
     ''' a Finally, because the shared StartPrint handler PrintPalletCardByTray reads it when the
     ''' print starts. 0 means no tray handler is attached in
     ''' PrintPalletCardsWithDetailForReceiptAsync.
     ''' </summary>
+    <ThreadStatic>
     Private Shared _PrintTrayNumber As Integer = 0
 
     Public Sub New(sysArgs As ISystemArguments, dbTrans As System.Data.Common.DbTransaction)
@@ -163,9 +164,9 @@ Public Class LabelGenerator
                     ' rework run ID stands for the group.
                     Dim reworkRunId As Integer = reworkGroup(0).ReworkRunId
                     If reworkRunId > 0 Then
-                        CreateLabel((From p In groupedPacks Select CInt(p.ID)), printer, sysargs, reworkRunId)
+                        CreateLabel((From p In reworkGroup Select CInt(p.ID)), printer, sysargs, reworkRunId)
                     Else
-                        CreateLabel((From p In groupedPacks Select CInt(p.ID)), printer, sysargs)
+                        CreateLabel((From p In reworkGroup Select CInt(p.ID)), printer, sysargs)
                     End If
                 Next
 
@@ -272,9 +273,9 @@ Public Class LabelGenerator
         End With
 
         Try
-            ' The printer lookup uses palletCardFormatId exactly as passed in, not the default
-            ' resolved above. With 0, it looks for a mapping to format 0.
-            Dim printPalletCardTo As DorleZa.BusinessObjects.Printer = SelectPalletCardPrinter(palletCardFormatId, userId)
+            ' The printer lookup uses the format resolved above, so a 0 passed in uses the
+            ' registry default.
+            Dim printPalletCardTo As DorleZa.BusinessObjects.Printer = SelectPalletCardPrinter(numCards, userId)
 
             Dim EnableTcpIpPrinting As Boolean = DorleZa.BusinessObjects.Registry.AppReg(_sysArgs).EnableTcpIpPrinting
             Dim UseLocalPrinting = EnableTcpIpPrinting AndAlso printPalletCardTo.PrinterTypeId = PrinterTypeIndex.iStar_Local
@@ -886,12 +887,11 @@ Public Class LabelGenerator
             If cardFormatId <= 0 Then Throw New ApplicationException($"No default {type.ToString} pallet card format set up.")
             Dim printerName As String = String.Empty
             ' With no printer passed, IsValidPrinter is always False, so the mapped printer is
-            ' always looked up. That lookup uses palletCardFormatId as passed, not
-            ' cardFormatId.
+            ' always looked up. That lookup uses the resolved cardFormatId.
             If printer Is Nothing Then
                 If Not IsValidPrinter(printer) Then
                     'try to fetch from data
-                    printer = SelectPalletCardPrinter(palletCardFormatId, userId)
+                    printer = SelectPalletCardPrinter(cardFormatId, userId)
                 End If
                 printerName = printer.NetworkShare
                 If printer.SpecifyPrintTray = True Then

@@ -353,7 +353,7 @@ Partial Class MasterPurchaseOrderOperationalCostSubReport
         Me.lblTotalPrice.StylePriority.UsePadding = False
         Me.lblTotalPrice.StylePriority.UseTextAlignment = False
         XrSummary1.FormatString = "{0:$0.00}"
-        XrSummary1.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary1.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.lblTotalPrice.Summary = XrSummary1
         Me.lblTotalPrice.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
         Me.lblTotalPrice.Weight = 0.67895864844674249R

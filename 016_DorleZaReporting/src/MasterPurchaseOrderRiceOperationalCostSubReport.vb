@@ -64,7 +64,7 @@ Public Class MasterPurchaseOrderRiceOperationalCostSubReport
             ' Text that does not convert to Decimal leaves the cell as bound.
             Dim value As Decimal = txtbox.Text
             txtbox.Text = String.Format("{0:n2}", value)
-            lblRowUnitPrice.Text = String.Format("{0:n3}", value)
+            If txtbox Is lblRowUnitPrice Then lblRowUnitPrice.Text = String.Format("{0:n3}", value)
         Catch ex As Exception
             'do nothing here
         End Try

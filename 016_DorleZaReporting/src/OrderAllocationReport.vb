@@ -9,6 +9,7 @@ Public Class OrderAllocationReport
     Private _sysArgs As ISystemArguments
 
     Private _reportSource As New DataTable
+    Private _groupedSource As DataTable
     Public Property Facility As String
     Public Property StartDate As String
     Public Property EndDate As String
@@ -25,8 +26,9 @@ Public Class OrderAllocationReport
 
     Private Sub OrderAllocationReport_BeforePrint(sender As Object, e As Drawing.Printing.PrintEventArgs) Handles Me.BeforePrint
         ' Keep the full ungrouped table here before DataSource is replaced below, because each
-        ' detail row needs every row of its order.
-        _reportSource = DirectCast(DataSource, DataTable)
+        ' detail row needs every row of its order. If DataSource is still the grouped table from an
+        ' earlier run, the full table kept then is used.
+        If DataSource IsNot _groupedSource Then _reportSource = DirectCast(DataSource, DataTable)
 
         ' make a temp table for grouping the data table to orders 
         Dim table = _reportSource.Clone
@@ -41,6 +43,7 @@ Public Class OrderAllocationReport
             table.Rows.Add(drCopy)
         Next
 
+        _groupedSource = table
         DataSource = table
 
         ' Set the Facility / Date labels

@@ -116,6 +116,7 @@ Partial Class OrderReconciliation
         '
         'DetailFieldTable0
         '
+        Me.Detail.Controls.AddRange(New DevExpress.XtraReports.UI.XRControl() {Me.DetailFieldTable0})
         Me.DetailFieldTable0.Location = New System.Drawing.Point(8, 0)
         Me.DetailFieldTable0.Name = "DetailFieldTable0"
         Me.DetailFieldTable0.Padding = New DevExpress.XtraPrinting.PaddingInfo(1, 1, 1, 1, 100.0!)
@@ -733,7 +734,7 @@ Partial Class OrderReconciliation
         '
         'GroupFooter1
         '
-        Me.GroupFooter1.Controls.AddRange(New DevExpress.XtraReports.UI.XRControl() {Me.GroupFooter1FieldTable0})
+        Me.GroupFooter1.Controls.AddRange(New DevExpress.XtraReports.UI.XRControl() {Me.GroupFooter1FieldTable0, Me.GroupFooter1XrLine})
         Me.GroupFooter1.Height = 22
         Me.GroupFooter1.KeepTogether = True
         Me.GroupFooter1.Level = -1

@@ -51,10 +51,10 @@ Public Class OrderShipmentSummary
 
     Private Sub SetMarketerAddressDetails()
         Dim addressArray() As String = Nothing
-        If Not String.IsNullOrEmpty(CStr(Me.GetCurrentColumnValue("MarketerAddress"))) Then
-            ' This splits on carriage return only, and each piece goes by index to
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("MarketerAddress"))) Then
+            ' This splits on line breaks, and each piece goes by index to
             ' lblMarketerAddress0 to lblMarketerAddress3.
-            addressArray = CStr(Me.GetCurrentColumnValue("MarketerAddress")).Split(Chr(13))
+            addressArray = CStr(Me.GetCurrentColumnValue("MarketerAddress")).Split(New String() {vbCrLf, vbCr, vbLf}, StringSplitOptions.None)
         End If
         If addressArray IsNot Nothing Then
             For i = 0 To addressArray.Count - 1
@@ -85,12 +85,16 @@ Public Class OrderShipmentSummary
         Dim Date_dropped As Date
         If dt.Rows.Count > 0 Then
 
-            Dim result = dt.AsEnumerable().OrderByDescending(Function(d) d("EstDepartureDate"))
+            Dim result = dt.AsEnumerable().Where(Function(d) Not d.IsNull("EstDepartureDate")).OrderByDescending(Function(d) d("EstDepartureDate"))
 
             ' Rows are sorted latest first, so Last gives the earliest estimated departure; for
             ' example, day 3 and day 10 print day 3.
-            Date_dropped = result.Select(Function(s) CDate(s("EstDepartureDate"))).Last
-            Me.lblETD.Text = Date_dropped.ToShortDateString
+            If result.Any() Then
+                Date_dropped = result.Select(Function(s) CDate(s("EstDepartureDate"))).Last
+                Me.lblETD.Text = Date_dropped.ToShortDateString
+            Else
+                Me.lblETD.Text = ""
+            End If
         Else
             Me.lblETD.Text = ""
         End If

@@ -441,7 +441,7 @@ Partial Class OrderSummaryReport
         XrSummary3.FormatString = "{0:#,#}"
         XrSummary3.Func = DevExpress.XtraReports.UI.SummaryFunc.DCount
         XrSummary3.IgnoreNullValues = True
-        XrSummary3.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary3.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.XrLabel5.Summary = XrSummary3
         Me.XrLabel5.Text = "XrLabel5"
         Me.XrLabel5.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopLeft
@@ -469,7 +469,7 @@ Partial Class OrderSummaryReport
         XrSummary4.FormatString = "{0:#,#}"
         XrSummary4.Func = DevExpress.XtraReports.UI.SummaryFunc.DCount
         XrSummary4.IgnoreNullValues = True
-        XrSummary4.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary4.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.XrLabel3.Summary = XrSummary4
         Me.XrLabel3.Text = "XrLabel3"
         Me.XrLabel3.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopLeft
@@ -495,7 +495,7 @@ Partial Class OrderSummaryReport
         Me.lblTotalAmount.StylePriority.UseFont = False
         Me.lblTotalAmount.StylePriority.UseTextAlignment = False
         XrSummary5.FormatString = "{0:C}"
-        XrSummary5.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary5.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.lblTotalAmount.Summary = XrSummary5
         Me.lblTotalAmount.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopRight
         '

@@ -15,6 +15,8 @@ Public Class PackPeriodDetail
     Private _exportPackPercentageTotal As Decimal
     Private _exportGradeIds As List(Of Object)
     Private _additionalGradeIds As List(Of Object)
+    Private _sourceTable As DataTable
+    Private _groupedTable As DataTable
 
     Public Sub New(sysargs As Torvovia.Interfaces.ISystemArguments, szReportTitle As String, additionalGradeIds As List(Of Object))
 
@@ -65,7 +67,11 @@ Public Class PackPeriodDetail
     End Sub
 
     Private Sub PackPeriodSummay_BeforePrint(sender As Object, e As PrintEventArgs) Handles Me.BeforePrint
-        Dim dt = DirectCast(Me.DataSource, DataTable)
+        If Me.DataSource IsNot _groupedTable Then _sourceTable = DirectCast(Me.DataSource, DataTable)
+        Dim dt = _sourceTable
+        _totalTrays = 0
+        _exportTraysTotal = 0
+        _tippedBinTotal = 0
         ' Clone copies only the schema, not the rows.
         Dim dtNewGradeColumn = dt.Clone
 
@@ -141,6 +147,7 @@ Public Class PackPeriodDetail
         _exportAverageSizeTotal = CalculateTotalExportAverageSize(dt)
         ' The report binds to the regrouped table from here, which carries the added Grade_
         ' columns that the constructor's bindings expect.
+        _groupedTable = dtNewGradeColumn
         Me.DataSource = dtNewGradeColumn
     End Sub
 

@@ -25,6 +25,8 @@ Public Class PackPeriodSummay
     Private _totalAtBin As Integer
     Private _AverageAtBin As Decimal
     Private _totalRows As Integer
+    Private _sourceTable As DataTable
+    Private _summaryTable As DataTable
 
 
     ''' <summary>
@@ -129,6 +131,15 @@ Public Class PackPeriodSummay
 
         ' DataSource must be a DataTable at this point; DirectCast throws otherwise.
         Dim dt = DirectCast(DataSource, DataTable)
+        ' A repeat run summarises the original rows again rather than the summary it produced.
+        If _summaryTable IsNot Nothing AndAlso dt Is _summaryTable Then dt = _sourceTable
+        _sourceTable = dt
+        _totalTrays = 0D
+        _exportTraysTotal = 0D
+        _tippedBinTotal = 0D
+        _totalAtBin = 0
+        _AverageAtBin = 0D
+        _totalRows = 0
 
         Dim dt2 = dt.Clone
 
@@ -213,6 +224,7 @@ Public Class PackPeriodSummay
         _exportAverageSizeTotal = CalculateTotalExportAverageSize(dt)
 
         DataSource = dt2
+        _summaryTable = dt2
     End Sub
 
     ''' <summary>

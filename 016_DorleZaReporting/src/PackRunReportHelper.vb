@@ -408,7 +408,9 @@ Public Class PackRunReportHelper
 
                 r("Quantity") = String.Format(r("Quantity"), "#")
                 ' Each row's share of all sampled quantity: 15 of a total 60 gives 25.
-                r("SamplePercentage") = String.Format(CDec(r("Quantity") / totalQuantity) * 100, "#,0.00")
+                If totalQuantity <> 0 Then
+                    r("SamplePercentage") = String.Format("{0:#,0.00}", CDec(r("Quantity") / totalQuantity) * 100)
+                End If
 
             Next
 

@@ -103,7 +103,7 @@ Partial Public Class PackingStationConsignmentNote
             ' With fewer than three address lines, the remaining lblOrgAddress labels are not
             ' written here. An empty address still yields one empty element, so lblOrgAddress1
             ' is set to "".
-            Dim addresses() As String = marketerAddress.Split(vbCrLf)
+            Dim addresses() As String = marketerAddress.Split(New String() {vbCrLf}, StringSplitOptions.None)
             ' At most three address lines are shown: with five lines ctr runs 0 to 2 and the
             ' last two are dropped.
             For ctr As Integer = 0 To Math.Min(addresses.Count - 1, 2)

@@ -24,6 +24,8 @@ Public Class PackoutBinSummary
 
     Private Sub SetColumnVisibility()
         Dim dt As DataTable = DataSource
+        ' A failed load leaves no table; the callers then hide the bin summary.
+        If dt Is Nothing Then Exit Sub
         Dim hasBins As Boolean = dt.AsEnumerable.Any(Function(dr) CType(dr.Item("Bins"), Integer) > 0)
         Dim hasCrates As Boolean = dt.AsEnumerable.Any(Function(dr) CType(dr.Item("Crates"), Integer) > 0)
 
@@ -64,6 +66,9 @@ Public Class PackoutBinSummary
             DataSource = New vw_RunPackoutTippedByPallet(_sysArgs, Nothing).ListAsDataTable(filterArgs)
 
         Catch ex As Exception
+            ' The cause is logged and DataSource left Nothing, which the packout reports check to
+            ' hide the bin summary.
+            _sysArgs.LogError(ex)
             DataSource = Nothing
         End Try
     End Sub

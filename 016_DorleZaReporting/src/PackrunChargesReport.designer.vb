@@ -541,7 +541,7 @@ Partial Class PackrunChargesReport
         '
         'GroupFooter1
         '
-        Me.GroupFooter1.Controls.AddRange(New DevExpress.XtraReports.UI.XRControl() {Me.GroupFooter1FieldTable0})
+        Me.GroupFooter1.Controls.AddRange(New DevExpress.XtraReports.UI.XRControl() {Me.GroupFooter1FieldTable0, Me.GroupFooter1XrLine})
         Me.GroupFooter1.Height = 22
         Me.GroupFooter1.KeepTogether = True
         Me.GroupFooter1.Level = 1

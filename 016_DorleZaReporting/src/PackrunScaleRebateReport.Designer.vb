@@ -398,7 +398,7 @@ Partial Class PackrunScaleRebateReport
         Me.XrTableCell40.StylePriority.UsePadding = False
         Me.XrTableCell40.StylePriority.UseTextAlignment = False
         XrSummary1.FormatString = "{0:#,#}"
-        XrSummary1.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary1.Running = DevExpress.XtraReports.UI.SummaryRunning.Group
         Me.XrTableCell40.Summary = XrSummary1
         Me.XrTableCell40.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
         Me.XrTableCell40.Weight = 0.2240117194366455R
@@ -416,7 +416,7 @@ Partial Class PackrunScaleRebateReport
         Me.XrTableCell42.Name = "XrTableCell42"
         Me.XrTableCell42.StylePriority.UseTextAlignment = False
         XrSummary2.FormatString = "{0:n2}"
-        XrSummary2.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary2.Running = DevExpress.XtraReports.UI.SummaryRunning.Group
         Me.XrTableCell42.Summary = XrSummary2
         Me.XrTableCell42.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
         Me.XrTableCell42.Weight = 0.3550518837805375R
@@ -428,7 +428,7 @@ Partial Class PackrunScaleRebateReport
         Me.XrTableCell43.Name = "XrTableCell43"
         Me.XrTableCell43.StylePriority.UseTextAlignment = False
         XrSummary3.FormatString = "{0:n2}"
-        XrSummary3.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary3.Running = DevExpress.XtraReports.UI.SummaryRunning.Group
         Me.XrTableCell43.Summary = XrSummary3
         Me.XrTableCell43.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
         Me.XrTableCell43.Weight = 0.3949481162194625R

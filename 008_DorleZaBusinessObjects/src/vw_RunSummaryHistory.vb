@@ -138,7 +138,7 @@ Public Class vw_RunSummaryHistory
         ' The second query is limited to the run IDs chosen by the first.
         Dim whereFormat As String = " WHERE dbo.vw_RunSummaryHistory.PackrunId IN ({0}) "
         Dim delimiter As String = ", "
-        where = String.Format(whereFormat, String.Join(delimiter, (From row In packRunsDt Select row.NzInt("PackrunId")).ToList))
+        where = If(packRunsDt.Rows.Count = 0, " WHERE 1 = 0 ", String.Format(whereFormat, String.Join(delimiter, (From row In packRunsDt Select row.NzInt("PackrunId")).ToList)))
         ' With this setting on, view rows whose PalletId is -1 are left out of every total below.
         If Registry.AppReg(mSysArgs).PalletisedProductOnlyForReporting Then
             where += " AND dbo.vw_RunSummaryHistory.PalletId <> -1"
@@ -193,7 +193,7 @@ Public Class vw_RunSummaryHistory
                     drv.Item(item.Key.Grade & " kg") = String.Format("{0}kg", Math.Round(CDec(item.Sum(Function(row) row.NzDec("PackedWeight"))), 2))
                     ' The share is the grade's packed kg over the run's total packed kg. For
                     ' example, 30 kg of a 120 kg run gives 25%, rounded to 2 places.
-                    drv.Item(item.Key.Grade & " %") = String.Format("{0}%", Math.Round(CDec(item.Sum(Function(row) row.NzDec("PackedWeight"))) / pr.Sum(Function(row) row.NzDec("PackedWeight")) * 100, 2))
+                    drv.Item(item.Key.Grade & " %") = String.Format("{0}%", If(pr.Sum(Function(row) row.NzDec("PackedWeight")) = 0, 0D, Math.Round(CDec(item.Sum(Function(row) row.NzDec("PackedWeight"))) / pr.Sum(Function(row) row.NzDec("PackedWeight")) * 100, 2)))
 
                 Next
 

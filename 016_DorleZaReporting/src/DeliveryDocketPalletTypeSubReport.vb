@@ -16,7 +16,7 @@ Public Class DeliveryDocketPalletTypeSubReport
 			Dim palletType As String = g(0)("PalletTypeDescription")
 			Dim gpt As String = g(0)("PalletTypeCode")
 			Dim gradeDesc = g(0)("GradeDescription")
-			Dim cnt As Integer = (From row In dt.AsEnumerable Where row.NzStr("PalletTypeCode") = gpt Select row.NzStr("PalletNumber") Distinct).Count()
+			Dim cnt As Integer = (From row In g Select row.NzStr("PalletNumber") Distinct).Count()
 			Dim r = final.NewRow()
 			r("Quantity") = cnt
 			r("PalletTypeDescription") = palletType & " - " & gradeDesc

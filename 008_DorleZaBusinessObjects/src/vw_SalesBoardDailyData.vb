@@ -1334,7 +1334,7 @@ Public Function ListAsDataTableForSalesBoard(filterArgs As FilterArguments, from
                 Product.LabelTypeID,
                 Product.ProductGroupID,
                 Product.ProductSizeId
-		", PackedAndInstoreWhere, Productclause, palletIndicatorClause, seasonClause, palletIndicatorClause, seasonClause, AllocatedDespatchedCommittedWher, Productclause, fromDate, toDate, Productclause, palletIndicatorClause, seasonClause, Productclause, Productclause)
+		", PackedAndInstoreWhere, Productclause, palletIndicatorClause, seasonClause, palletIndicatorClause, seasonClause, AllocatedDespatchedCommittedWher, Productclause, fromDate, toDate, If(sCodes <> "", " AND Despatch_4.SourceFacilityId IN (" & sCodes & ")", "") & Productclause, palletIndicatorClause, seasonClause, Productclause, Productclause)
 
   Try
     Using cmd As DbCommand = Data.CreateCommand(mSysArgs, mdbTransaction, filterArgs, sql, where, orderBy, groupBy)

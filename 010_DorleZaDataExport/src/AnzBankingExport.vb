@@ -272,7 +272,7 @@ Public Class AnzBankingExport
         _exportedFileName = exportFile
         _exportedDate = Now
 
-        If outputLines.Count = 0 Then Throw New ApplicationException("No data to export.")
+        If outputLines.Count = 0 OrElse _transactionCount = 0 Then Throw New ApplicationException("No data to export.")
 
         '//Write out the file
         folderPath = Registry.AppReg(_sysArgs).BankingExportFilePath

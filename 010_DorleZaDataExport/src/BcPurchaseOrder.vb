@@ -73,7 +73,10 @@ Public Class BcPurchaseOrder
                 errors.Add($"{payload.documentNumber} - {result.ErrorMessage}")
             Else
                 Dim id As Integer = CInt(invoice(0)("Id"))
-                SetPurchaseOrderExported(id)
+                Dim markResult As IMethodResult = SetPurchaseOrderExported(id)
+                If Not markResult.Result = IMethodResult.MethodResultStatus.SuccessFul Then
+                    errors.Add($"{payload.documentNumber} - {markResult.ErrorMessage}")
+                End If
             End If
             result = Nothing
 

@@ -211,7 +211,8 @@ Public Class BusinessCentralExport
 
     ''' <summary>
     ''' Requests an app-only token through the OAuth 2.0 client credentials grant. It blocks on
-    ''' .Result, so a failed request surfaces as an exception that the calling export catches.
+    ''' .Result, so a failed request surfaces as an exception that the calling export catches. A
+    ''' refusal keeps neither the token nor the expiry, so the API call that follows reports it.
     ''' </summary>
     Public Sub GetBearerToken()
         Dim tokenRequestString As String = _microsoftUrl
@@ -232,7 +233,9 @@ Public Class BusinessCentralExport
 
         Dim content As New FormUrlEncodedContent(values)
 
-        Dim response As BCTokenResponse = JsonSerialisationHelper.GetJsonObject(Of BCTokenResponse)(_client.PostAsync(tokenRequestString, content).Result)
+        Dim httpResponse = _client.PostAsync(tokenRequestString, content).Result
+        If Not httpResponse.IsSuccessStatusCode Then Return
+        Dim response As BCTokenResponse = JsonSerialisationHelper.GetJsonObject(Of BCTokenResponse)(httpResponse)
         _token = response.access_token
         ' The expiry is fixed at one hour from now; the lifetime in the response is not read.
         _tokenExpirationTime = Now.AddHours(1)

@@ -497,7 +497,7 @@ Public Class NorreroEdiExport
                 Case "WEIGHT"
                     Dim totalWeight = dt.AsEnumerable.Sum(Function(row) RadExtensions.NzDec(row, "TotalWeight"))
                     ' "0.00" with the invariant culture has no grouping, so 1234.5 becomes
-                    ' "1234.50". The consignment total uses CStr, which gives "1234.5".
+                    ' "1234.50". The consignment total has no format, which gives "1234.5".
                     value.InnerText = totalWeight.ToString("0.00", System.Globalization.CultureInfo.InvariantCulture)
                     unit.InnerText = "KG"
                     _totalWeight += totalWeight
@@ -527,10 +527,10 @@ Public Class NorreroEdiExport
                     total.InnerText = CStr(_totalItems)
                 Case 2
                     AppendXmlAttribute(doc, total, "Units", "WEIGHT")
-                    total.InnerText = CStr(_totalWeight)
+                    total.InnerText = _totalWeight.ToString(System.Globalization.CultureInfo.InvariantCulture)
                 Case 3
                     AppendXmlAttribute(doc, total, "Units", "CUBIC")
-                    total.InnerText = CStr(_totalCubic)
+                    total.InnerText = _totalCubic.ToString(System.Globalization.CultureInfo.InvariantCulture)
             End Select
             consignment.AppendChild(total)
         Next

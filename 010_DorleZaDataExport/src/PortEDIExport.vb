@@ -219,7 +219,7 @@ Public Class PortEDIExport
                 ' Humidity is omitted when it is zero or negative. ReeferInformation is omitted
                 ' entirely when both settings are at or below zero.
                 If Convert.ToDouble(Despatch.Order.HumiditySetting) > 0 Then
-                    AppendXmlElementWithValue(ReeferInformation_Element, "Humidity", CStr(Despatch.Order.HumiditySetting))
+                    AppendXmlElementWithValue(ReeferInformation_Element, "Humidity", Despatch.Order.HumiditySetting.ToString(System.Globalization.CultureInfo.InvariantCulture))
                 End If
 
                 If Despatch.Order.VentSetting > 0 Then

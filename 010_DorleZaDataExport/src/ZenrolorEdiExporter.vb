@@ -129,6 +129,7 @@ Public Class ZenrolorEdiExporter
 
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
         Catch ex As Exception
+            msysargs.ObjectEvents.CacheDrop()
             Return New MethodResult(IMethodResult.MethodResultStatus.Failed, ex.Message)
         End Try
     End Function

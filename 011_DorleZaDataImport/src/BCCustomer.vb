@@ -33,7 +33,7 @@ Public Class BCCustomer
 
     Public Sub ProcessMethodResult(ByVal methodResult As IMethodResult)
         If _baseImport IsNot Nothing Then
-            Dim test = New Decimal(_progress)
+            Dim test = New Decimal(_progress * 100)
             _baseImport.ProcessMethodResult(methodResult, test)
         End If
     End Sub
@@ -121,7 +121,7 @@ Public Class BCCustomer
                 billToCust = customers.Where(Function(x) x.no = ph.billToCustomerNo).FirstOrDefault
                 If billToCust Is Nothing Then
                     Dim ent As New Entity(_sysArgs)
-                    If ent.OpenRecordByEntityCode(ph.billToCustomerNo).Result = IMethodResult.MethodResultStatus.Success Then
+                    If ent.OpenRecordByEntityCode(ph.billToCustomerNo.Substring(0, Math.Min(20, ph.billToCustomerNo.Length))).Result = IMethodResult.MethodResultStatus.Success Then
                         entity = ent
                         entityFound = True
                     Else

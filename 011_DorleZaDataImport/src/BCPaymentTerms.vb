@@ -98,7 +98,7 @@ Public Class BCPaymentTerms
 
     Public Sub ProcessMethodResult(methodResult As IMethodResult)
         If _baseImport IsNot Nothing Then
-            _baseImport.ProcessMethodResult(methodResult, _progress)
+            _baseImport.ProcessMethodResult(methodResult, _progress * 100)
         End If
     End Sub
     Private Sub UpdateProgressBar(progress As Double, Optional errMsg As String = "")

@@ -97,7 +97,10 @@ Public Class BcImportBase
 
         Dim content As FormUrlEncodedContent = New FormUrlEncodedContent(requestData)
 
-        Dim response = JsonSerialisationHelper.GetJsonObject(Of BCTokenResponse)(_tokenClient.PostAsync(tokenEndpoint, content).Result)
+        ' A refusal keeps neither the token nor the expiry, so the API call that follows reports it.
+        Dim httpResponse = _tokenClient.PostAsync(tokenEndpoint, content).Result
+        If Not httpResponse.IsSuccessStatusCode Then Return
+        Dim response = JsonSerialisationHelper.GetJsonObject(Of BCTokenResponse)(httpResponse)
 
         _token = response.access_token
         ' Lifetime is fixed at one hour from now; the reply's own expiry is not read.

@@ -57,7 +57,7 @@ Public Class DispatchRequestLineImport
 			If requestRow IsNot Nothing Then
 				_order.OpenRecordByGardeLinRequestIdAndGardeLinConnectionId(requestRow.GardeLinId, requestRow.GardeLinConnectionId)
 				_despatch = _order.Despatches.
-				Where(Function(d) d.SourceFacilityId = CInt(facility.ID)).
+				Where(Function(d) d.SourceFacilityId = If(CInt(facility.ID) = 0, -1, CInt(facility.ID))).
 				FirstOrDefault
 
 				Dim orderId As Integer = _order.ID
@@ -184,7 +184,7 @@ Public Class DispatchRequestLineImport
 			filterArguments.GardeLinConnectionId("=") = requestRow.GardeLinConnectionId
 			If _order.OpenRecordByFilterArguments(filterArguments).Result = IMethodResult.MethodResultStatus.Successful Then
 				_despatch = _order.Despatches.
-				Where(Function(d) d.SourceFacilityId = CInt(_facility.ID)).
+				Where(Function(d) d.SourceFacilityId = If(CInt(_facility.ID) = 0, -1, CInt(_facility.ID))).
 				FirstOrDefault
 				Dim lineIds = dataSource.DispatchRequestLine.
 				Where(Function(lineRow) lineRow.DispatchRequestNumber = _order.OrderNumber AndAlso lineRow.GardeLinConnectionId = _order.GardeLinConnectionId).

@@ -810,7 +810,8 @@ Public Class InventoryImporter
                     Throw New Exception($"Error validating external load number: {readResult.ErrorMessage}")
                 Else
                     _inwardsReceipt.ExternalLoadNumber = allLoadNumbers.FirstOrDefault
-                    If _inwardsReceipt.SaveRecord.Result <> MethodResultStatus.Successful Then
+                    readResult = _inwardsReceipt.SaveRecord
+                    If readResult.Result <> MethodResultStatus.Successful Then
                         Throw New Exception($"Error saving inwards receipt: {readResult.ErrorMessage}")
                     End If
                 End If

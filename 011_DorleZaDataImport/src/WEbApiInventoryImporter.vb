@@ -554,6 +554,7 @@ Public Class WebApiInventoryImporter
         End If
 
         indicatorTypeId = obj.ID
+        _palletIndicatorTypes.Add(obj)
         Return indicatorTypeId
     End Function
 

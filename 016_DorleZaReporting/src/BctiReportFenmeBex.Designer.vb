@@ -22,6 +22,7 @@ Partial Public Class BctiReportFenmeBex
         Dim XrSummary13 As DevExpress.XtraReports.UI.XRSummary = New DevExpress.XtraReports.UI.XRSummary()
         Dim XrSummary14 As DevExpress.XtraReports.UI.XRSummary = New DevExpress.XtraReports.UI.XRSummary()
         Dim XrSummary15 As DevExpress.XtraReports.UI.XRSummary = New DevExpress.XtraReports.UI.XRSummary()
+        Dim XrSummary16 As DevExpress.XtraReports.UI.XRSummary = New DevExpress.XtraReports.UI.XRSummary()
         Me.Detail = New DevExpress.XtraReports.UI.DetailBand()
         Me.TopMargin = New DevExpress.XtraReports.UI.TopMarginBand()
         Me.BottomMargin = New DevExpress.XtraReports.UI.BottomMarginBand()
@@ -1054,11 +1055,14 @@ Partial Public Class BctiReportFenmeBex
         '
         'XrTableCell28
         '
-        Me.XrTableCell28.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("Text", Nothing, "vw_BctiReport.TotalCost", "{0:n2}")})
+        Me.XrTableCell28.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("Text", Nothing, "vw_BctiReport.TotalCost")})
         Me.XrTableCell28.Name = "XrTableCell28"
         Me.XrTableCell28.Padding = New DevExpress.XtraPrinting.PaddingInfo(3, 3, 1, 1, 100.0!)
         Me.XrTableCell28.StylePriority.UsePadding = False
         Me.XrTableCell28.StylePriority.UseTextAlignment = False
+        XrSummary16.FormatString = "{0:n2}"
+        XrSummary16.Running = DevExpress.XtraReports.UI.SummaryRunning.Group
+        Me.XrTableCell28.Summary = XrSummary16
         Me.XrTableCell28.TextAlignment = DevExpress.XtraPrinting.TextAlignment.BottomRight
         Me.XrTableCell28.Weight = 0.3121270817309715R
         '

@@ -186,12 +186,10 @@ Partial Public Class BctiReportFenmeBex
                     Where(Function(s) CType(s.GetDataRowValue("EntityAddressTypeId"), Integer) = invoiceAddressTypeId).
                     FirstOrDefault()
             If growerAddress IsNot Nothing Then
-                Dim line1 = String.Format("{0} {1}", growerAddress.StreetNumber, growerAddress.StreetRoad)
+                Dim line1 = String.Format("{0} {1}", growerAddress.StreetNumber, growerAddress.StreetRoad).Trim()
                 Dim line2 = growerAddress.Suburb
-                Dim line3 = String.Format("{0} {1}", growerAddress.CityTown, growerAddress.PostalCode)
+                Dim line3 = String.Format("{0} {1}", growerAddress.CityTown, growerAddress.PostalCode).Trim()
 
-                ' line1 and line3 always hold at least the joining space, so only line2 can be
-                ' left out by these checks.
                 If Not String.IsNullOrEmpty(line1) Then txt.Append(String.Format("{0}{1}", line1, vbNewLine))
                 If Not String.IsNullOrEmpty(line2) Then txt.Append(String.Format("{0}{1}", line2, vbNewLine))
                 If Not String.IsNullOrEmpty(line3) Then txt.Append(String.Format("{0}{1}", line3, vbNewLine))

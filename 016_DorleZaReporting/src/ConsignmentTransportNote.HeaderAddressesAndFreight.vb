@@ -103,7 +103,7 @@ Partial Public Class ConsignmentTransportNote
         ' The logo comes from the marketer first, then the source facility, then the company logo.
         ' A chosen source that has no logo clears the picture box rather than falling back to the
         ' next source.
-        If Registry.AppReg(Me._sysArgs).UseMarketer And despatch.Order.MarketerId > 0 And despatch.Order.Marketer.UseDetailsForDespatchDocuments Then
+        If Registry.AppReg(Me._sysArgs).UseMarketer AndAlso marketer IsNot Nothing AndAlso marketer.UseDetailsForDespatchDocuments Then
             If Not despatch.Order.Marketer.Logo Is Nothing Then
                 Dim logo As Image = ReportHelper.ByteArrayToImage(despatch.Order.Marketer.Logo)
                 ReportHelper.SetPictureBoxImage(Me, Me.pbCompanyLogo.Name, logo)
@@ -145,7 +145,7 @@ Partial Public Class ConsignmentTransportNote
 
             Dim builder As New Text.StringBuilder
 
-            If Not String.IsNullOrEmpty(CType(Me.GetCurrentColumnValue("DestinationRoad"), String)) Then
+            If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("DestinationRoad"))) Then
                 builder.Append(String.Format("{0} ", CType(Me.GetCurrentColumnValue("DestinationRoad"), String)))
             End If
             ' GetAddressLine empties the builder, so each address line starts with only its own
@@ -153,18 +153,18 @@ Partial Public Class ConsignmentTransportNote
             ' gives "Epping 2121 ".
             addressLine1 = GetAddressLine(builder)
 
-            If Not String.IsNullOrEmpty(CType(Me.GetCurrentColumnValue("DestinationSuburb"), String)) Then
+            If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("DestinationSuburb"))) Then
                 builder.Append(String.Format("{0} ", CType(Me.GetCurrentColumnValue("DestinationSuburb"), String)))
             End If
-            If Not String.IsNullOrEmpty(CType(Me.GetCurrentColumnValue("DestinationPostCode"), String)) Then
+            If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("DestinationPostCode"))) Then
                 builder.Append(String.Format("{0} ", CType(Me.GetCurrentColumnValue("DestinationPostCode"), String)))
             End If
             addressLine2 = GetAddressLine(builder)
 
-            If Not String.IsNullOrEmpty(CType(Me.GetCurrentColumnValue("DestinationTown"), String)) Then
+            If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("DestinationTown"))) Then
                 builder.Append(String.Format("{0} ", CType(Me.GetCurrentColumnValue("DestinationTown"), String)))
             End If
-            If Not String.IsNullOrEmpty(CType(Me.GetCurrentColumnValue("DestinationRegion"), String)) Then
+            If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("DestinationRegion"))) Then
                 builder.Append(String.Format("{0} ", CType(Me.GetCurrentColumnValue("DestinationRegion"), String)))
             End If
             addressLine3 = GetAddressLine(builder)
@@ -220,23 +220,23 @@ Partial Public Class ConsignmentTransportNote
 
         Dim builder As New Text.StringBuilder
 
-        If Not String.IsNullOrEmpty(CType(Me.GetCurrentColumnValue("SourceRoad"), String)) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("SourceRoad"))) Then
             builder.Append(String.Format("{0} ", CType(Me.GetCurrentColumnValue("SourceRoad"), String)))
         End If
         addressLine1 = GetAddressLine(builder)
 
-        If Not String.IsNullOrEmpty(CType(Me.GetCurrentColumnValue("SourceSuburb"), String)) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("SourceSuburb"))) Then
             builder.Append(String.Format("{0} ", CType(Me.GetCurrentColumnValue("SourceSuburb"), String)))
         End If
-        If Not String.IsNullOrEmpty(CType(Me.GetCurrentColumnValue("SourcePostCode"), String)) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("SourcePostCode"))) Then
             builder.Append(String.Format("{0} ", CType(Me.GetCurrentColumnValue("SourcePostCode"), String)))
         End If
         addressLine2 = GetAddressLine(builder)
 
-        If Not String.IsNullOrEmpty(CType(Me.GetCurrentColumnValue("SourceTown"), String)) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("SourceTown"))) Then
             builder.Append(String.Format("{0} ", CType(Me.GetCurrentColumnValue("SourceTown"), String)))
         End If
-        If Not String.IsNullOrEmpty(CType(Me.GetCurrentColumnValue("SourceRegion"), String)) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("SourceRegion"))) Then
             builder.Append(String.Format("{0} ", CType(Me.GetCurrentColumnValue("SourceRegion"), String)))
         End If
         addressLine3 = GetAddressLine(builder)

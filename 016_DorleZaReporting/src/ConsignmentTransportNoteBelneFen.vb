@@ -177,23 +177,23 @@ Partial Public Class ConsignmentTransportNoteBelneFen
         Dim AddressLine3 As String = String.Empty
         Dim AddressBuilder As New StringBuilder
 
-        If Not String.IsNullOrEmpty(CType(Me.GetCurrentColumnValue("DestinationRoad"), String)) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("DestinationRoad"))) Then
             AddressBuilder.Append(String.Format("{0} ", CType(Me.GetCurrentColumnValue("DestinationRoad"), String)))
         End If
         AddressLine1 = GetAddressLine(AddressBuilder)
 
-        If Not String.IsNullOrEmpty(CType(Me.GetCurrentColumnValue("DestinationSuburb"), String)) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("DestinationSuburb"))) Then
             AddressBuilder.Append(String.Format("{0} ", CType(Me.GetCurrentColumnValue("DestinationSuburb"), String)))
         End If
-        If Not String.IsNullOrEmpty(CType(Me.GetCurrentColumnValue("DestinationPostCode"), String)) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("DestinationPostCode"))) Then
             AddressBuilder.Append(String.Format("{0} ", CType(Me.GetCurrentColumnValue("DestinationPostCode"), String)))
         End If
         AddressLine2 = GetAddressLine(AddressBuilder)
 
-        If Not String.IsNullOrEmpty(CType(Me.GetCurrentColumnValue("DestinationTown"), String)) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("DestinationTown"))) Then
             AddressBuilder.Append(String.Format("{0} ", CType(Me.GetCurrentColumnValue("DestinationTown"), String)))
         End If
-        If Not String.IsNullOrEmpty(CType(Me.GetCurrentColumnValue("DestinationRegion"), String)) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("DestinationRegion"))) Then
             AddressBuilder.Append(String.Format("{0} ", CType(Me.GetCurrentColumnValue("DestinationRegion"), String)))
         End If
         AddressLine3 = GetAddressLine(AddressBuilder)
@@ -209,23 +209,23 @@ Partial Public Class ConsignmentTransportNoteBelneFen
         Dim AddressLine3 As String = String.Empty
         Dim AddressBuilder As New StringBuilder
 
-        If Not String.IsNullOrEmpty(CType(Me.GetCurrentColumnValue("SourceRoad"), String)) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("SourceRoad"))) Then
             AddressBuilder.Append(String.Format("{0} ", CType(Me.GetCurrentColumnValue("SourceRoad"), String)))
         End If
         AddressLine1 = GetAddressLine(AddressBuilder)
 
-        If Not String.IsNullOrEmpty(CType(Me.GetCurrentColumnValue("SourceSuburb"), String)) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("SourceSuburb"))) Then
             AddressBuilder.Append(String.Format("{0} ", CType(Me.GetCurrentColumnValue("SourceSuburb"), String)))
         End If
-        If Not String.IsNullOrEmpty(CType(Me.GetCurrentColumnValue("SourcePostCode"), String)) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("SourcePostCode"))) Then
             AddressBuilder.Append(String.Format("{0} ", CType(Me.GetCurrentColumnValue("SourcePostCode"), String)))
         End If
         AddressLine2 = GetAddressLine(AddressBuilder)
 
-        If Not String.IsNullOrEmpty(CType(Me.GetCurrentColumnValue("SourceTown"), String)) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("SourceTown"))) Then
             AddressBuilder.Append(String.Format("{0} ", CType(Me.GetCurrentColumnValue("SourceTown"), String)))
         End If
-        If Not String.IsNullOrEmpty(CType(Me.GetCurrentColumnValue("SourceRegion"), String)) Then
+        If Not String.IsNullOrEmpty(Convert.ToString(Me.GetCurrentColumnValue("SourceRegion"))) Then
             AddressBuilder.Append(String.Format("{0} ", CType(Me.GetCurrentColumnValue("SourceRegion"), String)))
         End If
         AddressLine3 = GetAddressLine(AddressBuilder)

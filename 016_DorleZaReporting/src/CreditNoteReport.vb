@@ -228,7 +228,7 @@ Public Class CreditNoteReport
     ''' Each group prints as one row, so the row's Total is rebuilt as rate times quantity and
     ''' rounded to cents. The rate is then derived back from that rounded total. For example, rate
     ''' 1.234 and quantity 3 give 3.702, stored as 3.70, which makes the rate 1.2333, stored as
-    ''' 1.23. A Quantity of zero makes the decimal division throw. These writes go into the bound
+    ''' 1.23. A Quantity of zero keeps the rate unchanged. These writes go into the bound
     ''' table, so the footer sums read the rounded totals.
     ''' </summary>
     Private Sub GroupHeader1_BeforePrint(sender As Object, e As System.Drawing.Printing.PrintEventArgs) Handles GroupHeader1.BeforePrint
@@ -236,7 +236,7 @@ Public Class CreditNoteReport
         If currentRow IsNot Nothing Then
             currentRow("Total") = CDec(currentRow("CreditRate")) * CDec(currentRow("Quantity"))
             currentRow("Total") = Format(CDec(currentRow("Total")), "0.00")
-            currentRow("CreditRate") = CDec(currentRow("Total")) / CDec(currentRow("Quantity"))
+            If CDec(currentRow("Quantity")) <> 0 Then currentRow("CreditRate") = CDec(currentRow("Total")) / CDec(currentRow("Quantity"))
             currentRow("CreditRate") = Format(CDec(currentRow("CreditRate")), "0.00")
         End If
     End Sub

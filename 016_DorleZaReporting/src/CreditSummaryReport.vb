@@ -114,7 +114,7 @@ Public Class CreditSummaryReport
                 ' cell within the footer.
                 szOutput = Format(_currentTotal + CDec(txtTotalGST.Text), "0.00")
             Else
-                szOutput = Format(_currentTotal + CDec(txtTotalGST.Text), "$0.00")
+                szOutput = Format(_currentTotal + CDec(txtTotalGST.Text.Replace("$", "")), "$0.00")
             End If
             CType(txtTotalIncGST, DevExpress.XtraReports.UI.XRFieldEmbeddableControl).Text = szOutput
 

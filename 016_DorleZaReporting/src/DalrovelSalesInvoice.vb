@@ -143,9 +143,10 @@ Partial Public Class DalrovelSalesInvoice
     End Sub
 
     Private Sub Detail_BeforePrint(sender As Object, e As PrintEventArgs) Handles GroupHeader3.BeforePrint
-        ' Line value is quantity times unit price. For example, 10 at 2.50 is 25.00, and at a 10
-        ' percent rate GST adds 2.50 for 27.50.
-        Dim val = CDec(GetCurrentColumnValue("Quantity")) * CDec(GetCurrentColumnValue("PricePerUnit"))
+        ' Line value is the group's summed quantity times unit price. For example, 10 at 2.50 is
+        ' 25.00, and at a 10 percent rate GST adds 2.50 for 27.50.
+        Dim qty = CType(DataSource, DataTable).AsEnumerable().Where(Function(r) Equals(r("ProductCode"), GetCurrentColumnValue("ProductCode")) AndAlso Equals(r("ProductDescription"), GetCurrentColumnValue("ProductDescription")) AndAlso Equals(r("PricePerUnit"), GetCurrentColumnValue("PricePerUnit")) AndAlso Equals(r("GSTApplicable"), GetCurrentColumnValue("GSTApplicable"))).Sum(Function(r) CDec(r("Quantity")))
+        Dim val = qty * CDec(GetCurrentColumnValue("PricePerUnit"))
         Dim gst = 0D
         LoadGstPercent(CDate(GetCurrentColumnValue("SalesInvoiceDate")))
         If CBool(GetCurrentColumnValue("GSTApplicable")) Then

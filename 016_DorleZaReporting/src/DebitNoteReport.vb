@@ -240,8 +240,8 @@ Public Class DebitNoteReport
             orgItems.Add("lblOrganisationEmail", .Email)
             orgItems.Add("lblOrganisationAbnNumber", .AbnNumber)
             orgItems.Add("lblOrganisationGstNumber", .GstNumber)
-            Dim reportAddressSplit As List(Of String) = .ReportAddress.Split(ControlChars.Cr).ToList()
-            ' Only three address labels exist, so at most three lines are used. Five CR-separated
+            Dim reportAddressSplit As List(Of String) = .ReportAddress.Split({ControlChars.CrLf}, StringSplitOptions.None).ToList()
+            ' Only three address labels exist, so at most three lines are used. Five CRLF-separated
             ' lines fill indexes 0 to 2, and a single line fills only lblOrgAddress1.
             Dim addrLinesCount As Int32 = Math.Min((reportAddressSplit.Count - 1), 2)
             For index As Int32 = 0 To addrLinesCount

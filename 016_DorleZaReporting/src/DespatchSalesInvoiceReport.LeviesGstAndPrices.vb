@@ -167,8 +167,8 @@ Partial Public Class DespatchSalesInvoiceReport
         drView("TotalPrice") = Format(CDec(drView("TotalPrice")), "0.00")
 
         ' UnitPrice is recalculated from the rounded TotalPrice, so the printed unit price agrees
-        ' with the printed total. A zero Quantity throws here.
-        drView("UnitPrice") = CDec(drView("TotalPrice")) / CDec(drView("Quantity"))
+        ' with the printed total. A zero Quantity keeps the unit price as it is.
+        If CDec(drView("Quantity")) <> 0 Then drView("UnitPrice") = CDec(drView("TotalPrice")) / CDec(drView("Quantity"))
         drView("UnitPrice") = Format(CDec(drView("UnitPrice")), "0.00")
 
 

@@ -315,12 +315,10 @@ Partial Public Class ExportConsignmentTransportNoteCalsaVel
 
         With orderMarketer
 
-            Dim formattedAddress As List(Of String) = .ReportAddress.Split(ControlChars.CrLf).ToList
+            Dim formattedAddress As List(Of String) = .ReportAddress.Split(New String() {vbCrLf}, StringSplitOptions.None).ToList
 
-            ' Only the even positions of the split address are appended, so with five parts, parts
-            ' 0, 2 and 4 appear on the note. The step of 2 skips the odd entries that the split
-            ' leaves between address lines.
-            For index As Integer = 0 To formattedAddress.Count - 1 Step 2
+            ' Every CRLF-separated address line is appended, in order.
+            For index As Integer = 0 To formattedAddress.Count - 1 Step 1
                 ' Text is appended to whatever the label already holds, so running this more than
                 ' once repeats the address.
                 lblOrgAddress.Text += String.Format("{0} ", formattedAddress(index))

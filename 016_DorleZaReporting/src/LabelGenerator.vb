@@ -584,9 +584,8 @@ Public Class LabelGenerator
             If binCardData.Rows.Count = 0 Then Return New MethodResult(IMethodResult.MethodResultStatus.Unsuccessful, "No bin card data found.")
 
             AddOrganisationInfoToDataTable(binCardData, _sysArgs, Nothing)
-            ' Uses palletCardFormatId as passed, not the resolved default, and always uses the
-            ' session user.
-            Dim printPalletCardTo As DorleZa.BusinessObjects.Printer = SelectPalletCardPrinter(palletCardFormatId)
+            ' Uses the resolved format, and always uses the session user.
+            Dim printPalletCardTo As DorleZa.BusinessObjects.Printer = SelectPalletCardPrinter(numCards)
             Dim EnableTcpIpPrinting As Boolean = DorleZa.BusinessObjects.Registry.AppReg(_sysArgs).EnableTcpIpPrinting
             Dim UseLocalPrinting = EnableTcpIpPrinting AndAlso printPalletCardTo.PrinterTypeId = PrinterTypeIndex.iStar_Local
             If Not UseLocalPrinting Then

@@ -112,7 +112,7 @@ Partial Public Class ObneTiaConsignmentNote
         ' The logo comes from the first match in this order: the marketer (when marketers are
         ' enabled and flagged for despatch documents), then the source facility, then the company
         ' logo from the registry.
-        If Registry.AppReg(_sysArgs).UseMarketer And currentDespatch.Order.MarketerId > 0 And currentDespatch.Order.Marketer.UseDetailsForDespatchDocuments Then
+        If Registry.AppReg(_sysArgs).UseMarketer AndAlso orderMarketer IsNot Nothing AndAlso orderMarketer.UseDetailsForDespatchDocuments Then
             If currentDespatch.Order.Marketer.Logo IsNot Nothing Then
                 Dim marketerLogo As Image = ReportHelper.ByteArrayToImage(currentDespatch.Order.Marketer.Logo)
                 ReportHelper.SetPictureBoxImage(Me, pbCompanyLogo.Name, marketerLogo)

@@ -325,7 +325,7 @@ Partial Class PackagingMaterialInventoryStocktake
         '
         Me.XrLabel3.BackColor = System.Drawing.Color.LightGray
         Me.XrLabel3.BorderColor = System.Drawing.Color.Transparent
-        Me.XrLabel3.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("Text", Nothing, "vw_PackagingMaterialInventoryStocktakeReport1.PackagingMaterialTypeDescription")})
+        Me.XrLabel3.DataBindings.AddRange(New DevExpress.XtraReports.UI.XRBinding() {New DevExpress.XtraReports.UI.XRBinding("Text", Nothing, "vw_PackagingMaterialInventoryStocktakeReport.PackagingMaterialTypeDescription")})
         Me.XrLabel3.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.XrLabel3.LocationFloat = New DevExpress.Utils.PointFloat(174.2917!, 2.0!)
         Me.XrLabel3.Name = "XrLabel3"

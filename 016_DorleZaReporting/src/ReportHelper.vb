@@ -169,7 +169,7 @@ Public Class ReportHelper
             marketerDetailsDic.Add("lblOrganisationAbnNumber", .AbnNumber)
             marketerDetailsDic.Add("lblOrganisationGstNumber", .GstNumber)
 
-            Dim addresses As List(Of String) = .ReportAddress.Split(vbCr).ToList()
+            Dim addresses As List(Of String) = .ReportAddress.Split(New String() {vbCrLf}, StringSplitOptions.None).ToList()
             ' At most three address lines are used. Example: five lines fill labels 1 to 3, and a
             ' single line fills only label 1, leaving labels 2 and 3 unset.
             For i As Integer = 0 To Math.Min(addresses.Count - 1, 2)

@@ -800,7 +800,7 @@ Partial Class RiceInwardsReceiptReport
         Me.lblBushelsReportTotal.Name = "lblBushelsReportTotal"
         Me.lblBushelsReportTotal.StylePriority.UseFont = False
         Me.lblBushelsReportTotal.StylePriority.UseTextAlignment = False
-        XrSummary6.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary6.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.lblBushelsReportTotal.Summary = XrSummary6
         Me.lblBushelsReportTotal.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopRight
         Me.lblBushelsReportTotal.TextFormatString = "{0:n2}"
@@ -814,7 +814,7 @@ Partial Class RiceInwardsReceiptReport
         Me.XrTableCell33.StylePriority.UseFont = False
         Me.XrTableCell33.StylePriority.UseTextAlignment = False
         XrSummary7.FormatString = "{0:#,#}"
-        XrSummary7.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary7.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.XrTableCell33.Summary = XrSummary7
         Me.XrTableCell33.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopRight
         Me.XrTableCell33.Weight = 0.21800351265064544R
@@ -826,7 +826,7 @@ Partial Class RiceInwardsReceiptReport
         Me.XrTableCell35.Name = "XrTableCell35"
         Me.XrTableCell35.StylePriority.UseFont = False
         Me.XrTableCell35.StylePriority.UseTextAlignment = False
-        XrSummary8.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary8.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.XrTableCell35.Summary = XrSummary8
         Me.XrTableCell35.TextAlignment = DevExpress.XtraPrinting.TextAlignment.TopRight
         Me.XrTableCell35.TextFormatString = "{0:#}"

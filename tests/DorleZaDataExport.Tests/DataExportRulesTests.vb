@@ -100,6 +100,21 @@ Public Class DataExportRulesTests
         Assert.Equal("""Con Note"",""Qty"",""To""", WriteCsv(dt, {"Con Note", "Qty", "To"})(0))
     End Sub
 
+    <Fact>
+    Public Sub TheFreightEdiCsvKeepsABlankFirstNumberAsAFieldAndDoublesQuotesInText()
+        Dim dt As New DataTable()
+        dt.Columns.Add("Pallets", GetType(Integer))
+        dt.Columns.Add("ConNote", GetType(String))
+        dt.Columns.Add("Consignee", GetType(String))
+        dt.Rows.Add(DBNull.Value, "CN003", "Fresh Co")
+        dt.Rows.Add(2, "CN004", "Say ""Hi"" Ltd")
+
+        Dim written = WriteCsv(dt, Nothing)
+        ' The null count still leaves its empty field, so the row does not shift left.
+        Assert.Equal(",""CN003"",""Fresh Co""", written(1))
+        Assert.Equal("2,""CN004"",""Say """"Hi"""" Ltd""", written(2))
+    End Sub
+
     Private Shared Function WriteCsv(dt As DataTable, headers As String()) As String()
         ' As ZenrolorEdiExporter.CreateEdiFile calls it; the stream must stay open for the attachment.
         Dim ms As New MemoryStream()

@@ -28,6 +28,24 @@ Public Class PoolBankingExportTests
         Assert.StartsWith("Packhouse Ltd,", line)
         Assert.Contains(",010123012345600,85000,POOL1,SUP1,GP-1001,0204560654321001,", line)
 
+        ' An invoice of a second pool, paid from its own code GROW2, carries that code's account and name, not the first invoice's.
+        For Each statement In {
+            "INSERT INTO [dbo].[OnlineBankingCode] ([BankingCode], [OriginatorName], [OtherPartyCodeEnumId], [OtherPartyReferenceEnumId], [OtherPartyParticularsEnumId], [Bank], [Branch], [AccountNo], [Suffix], [AccountName]) VALUES ('GROW2', 'Packhouse Two', 1, 5, 3, '03', '0200', '7654321', '01', 'Packhouse Two')",
+            "INSERT INTO [dbo].[PaymentPool] ([PaymentPoolCode], [OnlineBankingCodeId]) SELECT 'POOL2', [OnlineBankingCodeId] FROM [dbo].[OnlineBankingCode] WHERE [BankingCode] = 'GROW2'",
+            "INSERT INTO [dbo].[PaymentInvoice] ([PaymentPoolId], [SupplierId], [InvoiceNumber], [InvoiceDate]) SELECT p.[PaymentPoolId], s.[SupplierId], 'GP-1002', '20261210' FROM [dbo].[PaymentPool] p, [dbo].[Supplier] s WHERE p.[PaymentPoolCode] = 'POOL2' AND s.[SupplierCode] = 'SUP1'",
+            "INSERT INTO [dbo].[PaymentInvoiceLine] ([PaymentInvoiceId], [Quantity], [Rate], [Total]) SELECT [PaymentInvoiceId], 50, 10, 500 FROM [dbo].[PaymentInvoice] WHERE [InvoiceNumber] = 'GP-1002'"}
+            sysArgs.Db.ExecuteNonQuery(sysArgs.Db.GetSqlStringCommand(statement))
+        Next
+        Assert.Equal(0, DorleZaExamples.ExportExamples.BankingExport(sysArgs, {"3", folder, "GP-1001", "GP-1002"}))
+        Dim second As New PaymentInvoice(sysArgs)
+        second.OpenRecordByFilterArguments(New PaymentInvoice.FilterArguments With {.InvoiceNumber = "GP-1002"}).ThrowIfError()
+        Dim lines = File.ReadAllLines(Path.Combine(folder, second.ExportedFile))
+        Assert.Equal(2, lines.Length)
+        Assert.StartsWith("Packhouse Ltd,", lines.Single(Function(l) l.Contains(",GP-1001,")))
+        Assert.Contains(",010123012345600,85000,POOL1,SUP1,GP-1001,", lines.Single(Function(l) l.Contains(",GP-1001,")))
+        Assert.StartsWith("Packhouse Two,", lines.Single(Function(l) l.Contains(",GP-1002,")))
+        Assert.Contains(",030200765432101,50000,POOL2,SUP1,GP-1002,", lines.Single(Function(l) l.Contains(",GP-1002,")))
+
         ' The pool's banking code without an originator name stops the export, naming the code.
         sysArgs.Db.ExecuteNonQuery(sysArgs.Db.GetSqlStringCommand("UPDATE [dbo].[OnlineBankingCode] SET [OriginatorName] = ''"))
         Dim payments As New DataTable()

@@ -33,6 +33,19 @@ Public Class CustomFileReadingTests
     End Sub
 
     <Fact>
+    Public Sub CsvFileKeepsACommaInsideAQuotedCellAndReadsAnInchMarkInsideAnUnquotedCellAsText()
+        Dim path = IO.Path.GetTempFileName()
+        File.WriteAllLines(path, {"PalletNumber,Note,Qty", "P200,""Box, large"",5", "P201,Tray 12"",6"})
+        Dim dt = DataImportMethods.OpenCsvFile(path, 0)
+
+        Assert.Equal(3, dt.Columns.Count)
+        Assert.Equal(2, dt.Rows.Count)
+        Assert.Equal({"P200", "Box, large", "5"}, dt.Rows(0).ItemArray)
+        Assert.Equal({"P201", "Tray 12", "6"}, dt.Rows(1).ItemArray)
+        File.Delete(path)
+    End Sub
+
+    <Fact>
     Public Sub ExcelSheetIsPickedByNameAndCellsAreMatchedByColumnLetterWithDatesConverted()
         Dim path = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".xlsx")
         Using doc = SpreadsheetDocument.Create(path, SpreadsheetDocumentType.Workbook)

@@ -64,6 +64,19 @@ Public Class RequestAndFileImportTests
         Assert.False(result.IsSuccessful)
         Assert.Contains("could not find product : NOPE", result.ErrorMessage)
         Assert.False(New Order(_sysArgs).OpenRecordByGardeLinRequestIdAndGardeLinConnectionId(5002, 1).IsSuccessful)
+
+        ' For a facility whose id is 0 the despatch is saved with source facility -1, and importing the request again finds it.
+        requests = JsonConvert.DeserializeObject(Of List(Of DispatchRequestJson))(File.ReadAllText(DataFile("dispatch-requests.json")))
+        requests(0).GardeLinId = 5003
+        requests(0).DispatchRequestNumber = "DR5003"
+        requests(0).UsePalletAllocation = False
+        For i As Integer = 1 To 2
+            result = New DispatchRequestImporter(_sysArgs).ProcessImport(DataImportHelper.CreateDataSetFromJson(requests), New Facility(_sysArgs))
+            Assert.True(result.IsSuccessful, result.ErrorMessage)
+        Next
+        Dim repeated As New Order(_sysArgs)
+        repeated.OpenRecordByGardeLinRequestIdAndGardeLinConnectionId(5003, 1).ThrowIfError()
+        Assert.Equal(-1, Assert.Single(repeated.Despatches).SourceFacilityId)
     End Sub
 
     <Fact>
@@ -109,6 +122,23 @@ Public Class RequestAndFileImportTests
         Assert.Equal("ROY", Lookup("SELECT v.VarietyCode FROM SupplierSpecificVariety s JOIN Variety v ON v.VarietyId = s.VarietyId WHERE s.SupplierId = @id", CInt(supplier.ID)))
         Assert.Equal("Postal PO Box 12", Lookup("SELECT t.EntityAddressTypeDescription + ' ' + a.POBox FROM EntityAddress a JOIN EntityAddressType t ON t.EntityAddressTypeId = a.EntityAddressTypeId WHERE a.EntityId = @id", supplier.EntityId))
         Assert.Equal("03 1234 0123456 00", Lookup("SELECT Bank + ' ' + Branch + ' ' + AccountNo + ' ' + Suffix FROM EntityBankAccount WHERE EntityId = @id", supplier.EntityId))
+    End Sub
+
+    <Fact>
+    Public Sub ASupplierFileWithTwoBrandCodesInOneCellLinksBothBrands()
+        Using command = _sysArgs.Db.GetSqlStringCommand("INSERT INTO Brand (BrandCode, BrandDescription) VALUES ('XB', 'Extra')")
+            _sysArgs.Db.ExecuteNonQuery(command)
+        End Using
+        Dim file = Path.GetTempFileName()
+        Dim lines = IO.File.ReadAllLines(DataFile("suppliers.csv"))
+        IO.File.WriteAllLines(file, {lines(0), lines(1).Replace("SUP3", "SUP4").Replace(",DZ,ROY,", ",DZ; XB,ROY,")})
+        Dim details As New List(Of String)
+        Assert.Null(ImportFile(New SupplierFileImporter(_sysArgs), file, details))
+
+        Dim supplier As New Supplier(_sysArgs)
+        supplier.OpenRecordBySupplierCode("SUP4").ThrowIfError()
+        Assert.Equal("2 DZ XB", Lookup("SELECT CAST(COUNT(*) AS VARCHAR(5)) + ' ' + MIN(b.BrandCode) + ' ' + MAX(b.BrandCode) FROM SupplierSpecificBrand s JOIN Brand b ON b.BrandId = s.BrandId WHERE s.SupplierId = @id", CInt(supplier.ID)))
+        IO.File.Delete(file)
     End Sub
 
     <Fact>

@@ -61,6 +61,55 @@ Public Class DespatchDocumentsTests
         Assert.Contains("1 Orchard Lane", docket)
         Assert.Contains(invoice, Function(l) l.StartsWith("FM-APL-12" & vbTab & "Apples carton" & vbTab & "2.000") AndAlso l.EndsWith("$7.20" & vbTab & "$48.00"))
         Assert.Contains("Fresh Market Ltd", invoice)
+
+        ' The source facility loses its address (null Source columns) and the order's marketer id is 0, with marketers in use.
+        Using cmd = sysArgs.Db.GetSqlStringCommand($"DELETE FROM [dbo].[EntityAddress] WHERE EntityId = {facilityEntityId}; UPDATE [dbo].[Order] SET MarketerId = 0 WHERE OrderID = {orderId}")
+            sysArgs.Db.ExecuteNonQuery(cmd)
+        End Using
+        Registry.AppReg(sysArgs).UseMarketer = True
+        Dim bareNote = text(ReportHelper.CreateConsignmentNoteReport(sysArgs, despatchId))
+        Registry.AppReg(sysArgs).UseCalsaVelConsignmentNote = True
+        Dim calsaVelNote = text(ReportHelper.CreateConsignmentNoteReport(sysArgs, despatchId))
+
+        Assert.Contains("Market Road", bareNote)
+        Assert.Contains("12 Market Road", calsaVelNote)
+        Assert.DoesNotContain(bareNote.Concat(calsaVelNote), Function(l) l.Contains("Orchard Lane"))
+    End Sub
+
+    <Fact>
+    Public Sub TheDalrovelInvoiceMergesAProductsRowsAndTakesGstAtTheInvoiceDateEachTimeItIsBuilt()
+        Dim app As New CoreApplication($"Data Source=127.0.0.1,1433;Initial Catalog=DorleZaTest{Guid.NewGuid().ToString("N").Substring(0, 8)};User ID=sa;Password=sa", False)
+        DorleZaApplication.InstallAndRegister(app.SysArgs).ThrowIfError()
+        Dim sysArgs = app.SysArgs
+        Using cmd = sysArgs.Db.GetSqlStringCommand("INSERT INTO [dbo].[GSTRate] (StartDate, EndDate, Rate) VALUES ('20000101', '20240630', 10), ('20240701', '20991231', 15)")
+            sysArgs.Db.ExecuteNonQuery(cmd)
+        End Using
+        ' Two rows of one product at one price, invoiced on the last day of the 10% period.
+        Dim values As New Dictionary(Of String, Object) From {{"DespatchRef", "D80"}, {"ProductCode", "APL"}, {"ProductDescription", "Apples"}, {"Quantity", 10D}, {"PricePerUnit", 2.5D}, {"GSTApplicable", True},
+            {"SalesInvoiceDate", #6/30/2024#}, {"NumberOfDays", 30}, {"FromEndOfMonth", False}, {"EntityId", -1}, {"StreetNumber", "12"}, {"StreetRoad", "Market Road"}, {"CityTown", "Sydney"},
+            {"Region", "NSW"}, {"PostalCode", "2121"}, {"Country", "Australia"}}
+        Dim dt As New DataTable("vw_DalrovelSalesInvoice")
+        For Each name In vw_DalrovelSalesInvoice.FieldNames.ToArray()
+            dt.Columns.Add(name, If(values.ContainsKey(name), values(name).GetType(), GetType(String)))
+        Next
+        For Each quantity In {10D, 6D}
+            values("Quantity") = quantity
+            dt.Rows.Add(dt.Columns.Cast(Of DataColumn)().Select(Function(c) If(values.ContainsKey(c.ColumnName), values(c.ColumnName), DBNull.Value)).ToArray())
+        Next
+
+        ' Built for the preview, then again for the export.
+        Dim report As New DalrovelSalesInvoice(sysArgs) With {.DataSource = dt, .DataMember = ""}
+        report.CreateDocument()
+        report.CreateDocument()
+        Dim lines As List(Of String)
+        Using ms As New MemoryStream()
+            report.ExportToText(ms)
+            lines = System.Text.Encoding.UTF8.GetString(ms.ToArray()).Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) l.Trim()).ToList()
+        End Using
+
+        Assert.Contains("APL" & vbTab & "Apples" & vbTab & "16" & vbTab & "2.50" & vbTab & "10.0000" & vbTab & "44.00", lines)
+        Assert.Contains("Total GST" & vbTab & "4.00", lines)
+        Assert.Contains("INVOICE TOTAL (INC GST)" & vbTab & "44.00", lines)
     End Sub
 
 End Class

@@ -98,11 +98,13 @@ Public Class BCPaymentTerms
 
     Public Sub ProcessMethodResult(methodResult As IMethodResult)
         If _baseImport IsNot Nothing Then
-            _baseImport.ProcessMethodResult(methodResult, _progress)
+            _baseImport.ProcessMethodResult(methodResult, _progress * 100)
         End If
     End Sub
     Private Sub UpdateProgressBar(progress As Double, Optional errMsg As String = "")
-        _baseImport.UpdateProgress(progress * 100, errMsg)
+        If _baseImport IsNot Nothing Then
+            _baseImport.UpdateProgress(progress * 100, errMsg)
+        End If
     End Sub
 End Class
 Public Class BcPaymentTermsResponse

@@ -52,7 +52,7 @@ Partial Public Class DespatchSalesInvoiceReport
         Else
             lblLevyValue.Text = String.Format("{0:c2}", totalLevy)
         End If
-        If totalLevy > 0 Then
+        If totalLevy = 0 Then
             xrtTotals.Rows.Remove(xrtrLevies)
         End If
         Return totalLevy
@@ -96,7 +96,7 @@ Partial Public Class DespatchSalesInvoiceReport
             End If
         End If
 
-        If Not String.IsNullOrEmpty(bankDetails) Then
+        If Not String.IsNullOrEmpty(bankDetails) AndAlso Not lblFooterText.Text.EndsWith(bankDetails) Then
             lblFooterText.Text += vbCrLf + vbCrLf + vbCrLf
             lblFooterText.Text += bankDetails
         End If
@@ -167,8 +167,8 @@ Partial Public Class DespatchSalesInvoiceReport
         drView("TotalPrice") = Format(CDec(drView("TotalPrice")), "0.00")
 
         ' UnitPrice is recalculated from the rounded TotalPrice, so the printed unit price agrees
-        ' with the printed total. A zero Quantity throws here.
-        drView("UnitPrice") = CDec(drView("TotalPrice")) / CDec(drView("Quantity"))
+        ' with the printed total. A zero Quantity keeps the unit price as it is.
+        If CDec(drView("Quantity")) <> 0 Then drView("UnitPrice") = CDec(drView("TotalPrice")) / CDec(drView("Quantity"))
         drView("UnitPrice") = Format(CDec(drView("UnitPrice")), "0.00")
 
 

@@ -219,10 +219,10 @@ Partial Public Class TransactionManager
 	End Function
 
 	''' <summary>
-	''' Builds all pallet, pack and line changes in memory and then writes them in bulk. For a Debit
-	''' transaction it also adds the collected amount to the debit note total. Debit note lines that
-	''' are new are the exception: they are saved immediately so their ID exists before packs
-	''' reference it.
+	''' Builds all pallet, pack and line changes in memory and then writes them in bulk. It also adds
+	''' the collected amount to the debit note total; for a type other than Debit that amount is
+	''' negative. Debit note lines that are new are the exception: they are saved immediately so
+	''' their ID exists before packs reference it.
 	''' </summary>
 	Private Function Process_BulkDebitNoteCreation(processObjects As TransactionManagerProcessObjects, ByRef errMsg As String) As Boolean
 		With processObjects.TransHeader
@@ -306,11 +306,8 @@ Partial Public Class TransactionManager
 			'## Fresh-749A2
 			'## Update the debitnote
 			bulkManager = Nothing
-			If processObjects.TransHeader.TransTypeId = DorleZaConstants.TransTypeIndex.Debit Then
-				processObjects.DebitNote.Total += totalAmount
-			Else
-				processObjects.DebitNote.Total += totalAmount
-			End If
+			' totalAmount is already signed: negative for a removal (see Process_TransPack_BulkDebitNoteLineCreation).
+			processObjects.DebitNote.Total += totalAmount
 
 			lResult = processObjects.DebitNote.SaveRecord()
 			If lResult.Result <> IMethodResult.MethodResultStatus.Complete Then

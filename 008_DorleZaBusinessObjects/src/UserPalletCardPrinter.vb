@@ -144,7 +144,7 @@ Partial Public Class UserPalletCardPrinter
         Dim filterArgs As New FilterArguments
         filterArgs.AppUserId = appUserId
         filterArgs.PalletCardFormatId = palletCardFormatId
-        If obj.OpenRecordWithProperties(filterArgs, New String() {"UserPalletCardPrinterId", DISPLAY_FIELDNAME, "PalletCardFormatId", FieldNames.PrinterId, "DeletedDate", "CreatedDateTime", "ConcurTimeStamp"}).IsSuccessful Then
+        If obj.OpenRecordWithProperties(filterArgs, FieldNames.ToArray()).IsSuccessful Then
             obj.PrinterId = printerId
         Else
             obj = New UserPalletCardPrinter(sysArgs, dbTrans) With {.AppUserId = appUserId, .PalletCardFormatId = palletCardFormatId, .PrinterId = printerId}

@@ -188,19 +188,20 @@ Public Class vw_RunSummaryHistory
                 drv.Item("Planting") = pr.Key.Planting
                 drv.Item("Type") = pr.Key.PackrunType
 
+                Dim runPackedWeight As Decimal = pr.Sum(Function(row) row.NzDec("PackedWeight"))
                 For Each item In pr.GroupBy(Function(row) New With {Key .Grade = row.NzStr("GradeDescription")})
 
                     drv.Item(item.Key.Grade & " kg") = String.Format("{0}kg", Math.Round(CDec(item.Sum(Function(row) row.NzDec("PackedWeight"))), 2))
                     ' The share is the grade's packed kg over the run's total packed kg. For
                     ' example, 30 kg of a 120 kg run gives 25%, rounded to 2 places.
-                    drv.Item(item.Key.Grade & " %") = String.Format("{0}%", If(pr.Sum(Function(row) row.NzDec("PackedWeight")) = 0, 0D, Math.Round(CDec(item.Sum(Function(row) row.NzDec("PackedWeight"))) / pr.Sum(Function(row) row.NzDec("PackedWeight")) * 100, 2)))
+                    drv.Item(item.Key.Grade & " %") = String.Format("{0}%", If(runPackedWeight = 0, 0D, Math.Round(CDec(item.Sum(Function(row) row.NzDec("PackedWeight"))) / runPackedWeight * 100, 2)))
 
                 Next
 
                 ' Only the first row's TippedWeight is read, so the value is treated as one figure
                 ' per run and not summed across grade rows.
                 drv.Item("Total Tipped(kg)") = String.Format("{0}kg", Math.Round(pr.First.NzDec("TippedWeight"), 2))
-                drv.Item("Total Packout(kg)") = String.Format("{0}kg", Math.Round(pr.Sum(Function(row) row.NzDec("PackedWeight")), 2))
+                drv.Item("Total Packout(kg)") = String.Format("{0}kg", Math.Round(runPackedWeight, 2))
 
                 ' A tipped weight of zero shows as 0%, so the division below is never by zero.
                 If pr.First.NzDec("TippedWeight") = 0 Then
@@ -209,7 +210,7 @@ Public Class vw_RunSummaryHistory
                 Else
                     ' The packout is total packed over tipped. For example, 90 kg packed from 120
                     ' kg tipped gives 75%.
-                    drv.Item("Total Packout(%)") = String.Format("{0}%", Math.Round(pr.Sum(Function(row) row.NzDec("PackedWeight")) / pr.First.NzDec("TippedWeight") * 100, 2))
+                    drv.Item("Total Packout(%)") = String.Format("{0}%", Math.Round(runPackedWeight / pr.First.NzDec("TippedWeight") * 100, 2))
 
                 End If
 

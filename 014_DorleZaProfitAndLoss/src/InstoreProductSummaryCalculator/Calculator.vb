@@ -79,9 +79,6 @@ Public Class Calculator
     ''' <returns></returns>
     Public Function Calculate(receiptIds As List(Of Integer)) As IMethodResult
 
-        'Clear the previous packrun pair scenarios
-        _previousPackrunPairs = New List(Of Tuple(Of Integer, Integer))
-
         _cache.Init()
 
         ' Summaries are only staged here. ThrowIfError stops the run before the delete, so a

@@ -78,15 +78,11 @@ Public Class AsbBankingExport
             Throw New Exception(errMessage)
         End If
         Dim rgx As New System.Text.RegularExpressions.Regex("[^0-9]")
-        Dim tempPartyAccount As String = ""
-        Dim tempOriginatorName As String = ""
-        If _paymentLines.Rows.Count > 0 Then
-            tempPartyAccount = CStr(row("Bank")) & CStr(row("Branch")) & CStr(row("AccountNo")) & CStr(row("Suffix"))
-            tempOriginatorName = row("BankAccountName")
-            ' The first field is capped at 20 characters.
-            If tempOriginatorName.Length > 20 Then
-                tempOriginatorName = tempOriginatorName.Substring(0, 20)
-            End If
+        Dim tempPartyAccount As String = CStr(row("Bank")) & CStr(row("Branch")) & CStr(row("AccountNo")) & CStr(row("Suffix"))
+        Dim tempOriginatorName As String = row("BankAccountName")
+        ' The first field is capped at 20 characters.
+        If tempOriginatorName.Length > 20 Then
+            tempOriginatorName = tempOriginatorName.Substring(0, 20)
         End If
         ' Strips every non-digit, so "12-3456-0012345-00" becomes "123456001234500".
         Dim partyAccount As String = rgx.Replace(tempPartyAccount, "")

@@ -167,7 +167,7 @@ Public Class PackrunInvoicingExport
         totalGross += Enumerable.Sum(throughputDt.AsEnumerable(), Function(dr) dr.NzDec("Total"))
 
         For Each dr As DataRow In throughputDt.Rows
-            Dim line As String = String.Join(",", "LINE", CsvField(dr.NzStr("Branch")), CsvField(dr.NzStr("VarietyCode")), CsvField(dr.NzStr("VarietyDescription")), CsvField(dr.NzStr("GradeCode")), CsvField(dr.NzStr("Code")), CsvField(dr.NzStr("Description")), dr.NzDec("Quantity"), dr.NzDec("Rate").ToString("0.000000"))
+            Dim line As String = InvoiceLine(dr)
 
             throughputLines.Add(line)
         Next
@@ -186,7 +186,7 @@ Public Class PackrunInvoicingExport
         totalGross += Enumerable.Sum(packagingDt.AsEnumerable(), Function(dr) dr.NzDec("Total"))
 
         For Each dr As DataRow In packagingDt.Rows
-            Dim line As String = String.Join(",", "LINE", CsvField(dr.NzStr("Branch")), CsvField(dr.NzStr("VarietyCode")), CsvField(dr.NzStr("VarietyDescription")), CsvField(dr.NzStr("GradeCode")), CsvField(dr.NzStr("Code")), CsvField(dr.NzStr("Description")), dr.NzDec("Quantity"), dr.NzDec("Rate").ToString("0.000000"))
+            Dim line As String = InvoiceLine(dr)
 
             packagingLines.Add(line)
         Next
@@ -208,6 +208,10 @@ Public Class PackrunInvoicingExport
             Return """" & value.Replace("""", """""") & """"
         End If
         Return value
+    End Function
+
+    Private Function InvoiceLine(dr As DataRow) As String
+        Return String.Join(",", "LINE", CsvField(dr.NzStr("Branch")), CsvField(dr.NzStr("VarietyCode")), CsvField(dr.NzStr("VarietyDescription")), CsvField(dr.NzStr("GradeCode")), CsvField(dr.NzStr("Code")), CsvField(dr.NzStr("Description")), dr.NzDec("Quantity"), dr.NzDec("Rate").ToString("0.000000"))
     End Function
 
     ''' <summary>

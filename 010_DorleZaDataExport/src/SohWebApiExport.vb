@@ -274,7 +274,7 @@ Public Class SohWebApiExport
         Dim result As New List(Of PalletIndicatorJson)
         For Each palletIndicator In _palletIndicatorData.AsEnumerable.Where(Function(w) w("PalletNumber") = PalletNumber)
             ' Rows with no indicator code are skipped instead of being sent as blank indicators.
-            If IsDBNull(palletIndicator("PalletIndicatorCode")) OrElse String.IsNullOrEmpty(CType(palletIndicator("PalletIndicatorCode"), String)) Then Continue For
+            If String.IsNullOrEmpty(palletIndicator.NzStr("PalletIndicatorCode")) Then Continue For
             result.Add(New PalletIndicatorJson With {.Code = CType(palletIndicator("PalletIndicatorCode"), String), .PalletIndicatorType = New PalletIndicatorTypeJson With {.Code = CType(palletIndicator("PalletIndicatorTypeCode"), String), .Description = CType(palletIndicator("PalletIndicatorTypeDescription"), String), .SendToPackhouse = CType(palletIndicator("SentFromMarketer"), Boolean)}})
         Next
         Return result

@@ -158,14 +158,15 @@ Public Class BCCustomer
                     shipToAddresses = shipToCreator.GetShipToAddresses
                 End If
 
-                Dim resultV As IMethodResult = customer.OpenRecordByCustomerCode(ph.no.Substring(0, Math.Min(20, ph.no.Length)))
+                ' Codes are cut to 20 characters. For example, a 25-character number keeps only
+                ' its first 20 characters.
+                Dim customerCode As String = ph.no.Substring(0, Math.Min(20, ph.no.Length))
+                Dim resultV As IMethodResult = customer.OpenRecordByCustomerCode(customerCode)
                 If resultV.Result <> IMethodResult.MethodResultStatus.Success Then
                     customer.AddNew()
                 End If
 
-                ' Codes are cut to 20 characters. For example, a 25-character number keeps only
-                ' its first 20 characters.
-                customer.CustomerCode = ph.no.Substring(0, Math.Min(20, ph.no.Length))
+                customer.CustomerCode = customerCode
                 customer.CustomerDescription = ph.name
                 customer.Email = ph.email
                 customer.PhoneNumber = ph.phoneNo
@@ -282,11 +283,12 @@ Public Class BCCustomer
         Dim entityAddress = New EntityAddress(_sysArgs)
         Dim entityComm = New EntityCommunication(_sysArgs)
         With custJson
-            If entity.OpenRecordByEntityCode(.no.Substring(0, Math.Min(20, .no.Length))).Result <> IMethodResult.MethodResultStatus.Success Then
+            Dim entityCode As String = .no.Substring(0, Math.Min(20, .no.Length))
+            If entity.OpenRecordByEntityCode(entityCode).Result <> IMethodResult.MethodResultStatus.Success Then
                 entity.AddNew()
                 ' The code is set only when the entity is created, so existing entities keep their
                 ' code.
-                entity.EntityCode = .no.Substring(0, Math.Min(20, .no.Length))
+                entity.EntityCode = entityCode
             End If
 
             entity.EntityName = .name

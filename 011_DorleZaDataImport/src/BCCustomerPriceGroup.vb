@@ -33,7 +33,7 @@ Public Class BCCustomerPriceGroup
         _baseImport.UpdateProgress(progress * 100, errMsg)
     End Sub
     Public Sub ShowError(errMsg As String)
-        _baseImport.UpdateProgress(_progress * 100, errMsg)
+        UpdateProgressBar(_progress, errMsg)
     End Sub
 
     Public Function GetPriceGroups() As IEnumerable(Of BcCustomerPriceGroupJson)

@@ -430,10 +430,13 @@ Public Class CustomerFileImporter
                 e.Email = row.NzStr(EntityStrings.Email)
 
                 Dim msgResult = e.SaveRecord
+                Dim customerDr = From cDr In _customerData.AsEnumerable
+                                 Where entityCode = cDr.NzStr(EntityStrings.EntityCode)
                 If msgResult.Result <> IMethodResult.MethodResultStatus.Successful Then
                     Dim saveRecords = From dr In _entityData.AsEnumerable
                                       Where dr.NzStr(EntityStrings.EntityCode).ToLower = entityCode.ToLower AndAlso Not String.IsNullOrEmpty(dr.NzStr(EntityStrings.EntityDescription))
-                    If saveRecords IsNot Nothing AndAlso saveRecords.Count > 1 Then
+                    Dim saveRecordCount As Integer = saveRecords.Count
+                    If saveRecordCount > 1 Then
                         msgResult.ErrorMessage = $"Entity Code exists multiple times in the file with an Entity Description or different details. Correct the file so entity details all match for '{entityCode}' before importing."
                         ' The report line is stepped back by one because a repeated code with
                         ' different details fails on a later group, not the first.
@@ -441,17 +444,14 @@ Public Class CustomerFileImporter
                     End If
                     errorsExist = True
                     RaiseUpdateDetailsEvent($"Line {lineNumber}: Error creating {e.ClassNameAsWords} for entity code '{entityCode}'. {msgResult.ErrorMessage}")
-                    If saveRecords.Count <= 1 Then
-                        lineNumber += (From cDr In _customerData.AsEnumerable
-                                       Where entityCode = cDr.NzStr(EntityStrings.EntityCode)).Count
+                    If saveRecordCount <= 1 Then
+                        lineNumber += customerDr.Count
                     End If
                 Else
                     ' add this code to the mapping table so it can be used by other import routines
                     AddValidCodeToMappingObject(EntityStrings.EntityCode, entityCode, "", CInt(e.ID))
 
                     ' create the customer for this entity
-                    Dim customerDr = From cDr In _customerData.AsEnumerable
-                                     Where entityCode = cDr.NzStr(EntityStrings.EntityCode)
                     ' Child queries compare the entity code with "=", separately from the
                     ' case-insensitive duplicate check above.
                     If customerDr IsNot Nothing AndAlso customerDr.Count > 0 Then

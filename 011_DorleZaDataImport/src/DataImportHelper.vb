@@ -45,6 +45,15 @@ Public Class DataImportHelper
         End Function
 
         ''' <summary>
+        ''' The order's despatch from the given facility, or Nothing. A facility id of 0 is stored
+        ''' as -1 on the despatch.
+        ''' </summary>
+        Public Shared Function FacilityDespatch(order As BusinessObjects.Order, facility As BusinessObjects.Facility) As BusinessObjects.Despatch
+            Dim sourceFacilityId As Integer = If(CInt(facility.ID) = 0, -1, CInt(facility.ID))
+            Return order.Despatches.FirstOrDefault(Function(d) d.SourceFacilityId = sourceFacilityId)
+        End Function
+
+        ''' <summary>
         ''' Unlike a miss, an error returns Nothing rather than defaultIfNotFound, so callers cannot
         ''' tell it apart from a missing default.
         ''' </summary>

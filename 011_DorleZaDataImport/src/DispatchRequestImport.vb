@@ -68,7 +68,9 @@ Public Class DispatchRequestImport
 
 		Dim _mr As MethodResult
 		Dim _importErrors As New List(Of String)
+		' A facility id of 0 is stored as -1 on the despatch.
 		Dim sourceFacilityId As Integer = facility.ID
+		If sourceFacilityId = 0 Then sourceFacilityId = -1
 		Dim order As Order
 		Dim despatch As Despatch
 		Dim GardeLinMarketerId As Integer = AppReg(sysArgs).DefaultGardeLinMarketerId
@@ -137,8 +139,9 @@ Public Class DispatchRequestImport
 			order.VentSetting = dispatchrequestrow.VentSetting
 			order.HumiditySetting = dispatchrequestrow.HumiditySetting
 			order.TemperatureSetting = dispatchrequestrow.TemperatureSetting
-			order.DocumentCutOff = If(dispatchrequestrow.ShipmentRowByShipment_DispatchRequest, dataSource.Shipment.First()).DocumentCutOff
-			order.CutOff = If(dispatchrequestrow.ShipmentRowByShipment_DispatchRequest, dataSource.Shipment.First()).CutOffDate
+			Dim cutOffShipment = If(dispatchrequestrow.ShipmentRowByShipment_DispatchRequest, dataSource.Shipment.First())
+			order.DocumentCutOff = cutOffShipment.DocumentCutOff
+			order.CutOff = cutOffShipment.CutOffDate
 			order.ContainerDepot = dispatchrequestrow.ContainerDepot
 
 			Dim shipmentRow = dataSource.Shipment.FirstOrDefault(Function(x) x.ShipmentNumber = dispatchrequestrow.ShipmentNumber)
@@ -187,7 +190,7 @@ Public Class DispatchRequestImport
 
 			' An order keeps at most one despatch per source facility. A matching one is updated
 			' in place instead of being duplicated.
-			despatch = order.Despatches.FirstOrDefault(Function(d) d.SourceFacilityId = If(sourceFacilityId = 0, -1, sourceFacilityId))
+			despatch = order.Despatches.FirstOrDefault(Function(d) d.SourceFacilityId = sourceFacilityId)
 
 			If despatch Is Nothing Then
 				despatch = New Despatch(sysArgs, dbTrans)
@@ -243,12 +246,7 @@ Public Class DispatchRequestImport
 			Else
 				despatch.EntityAddressId = despatchAddress.ID
 
-				' A facility id of 0 is stored as -1.
-				If sourceFacilityId = 0 Then
-					despatch.SourceFacilityId = -1
-				Else
-					despatch.SourceFacilityId = sourceFacilityId
-				End If
+				despatch.SourceFacilityId = sourceFacilityId
 
 				_mr = despatch.SaveRecord()
 				If _mr.Result <> IMethodResult.MethodResultStatus.Success Then

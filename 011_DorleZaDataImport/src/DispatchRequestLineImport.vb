@@ -10,7 +10,6 @@ Public Class DispatchRequestLineImport
 	Private _product As Product
 	Private _order As Order
 	Private _despatch As Despatch
-	Private _facility As BusinessObjects.Facility
 
 	''' <summary>
 	''' Every business object shares the caller's transaction.
@@ -41,7 +40,6 @@ Public Class DispatchRequestLineImport
 		Dim filterArgument = New BusinessObjects.OrderLine.FilterArguments
 
 		Init(sysArgs, dbTrans)
-		_facility = facility
 		Dim orderLine As New BusinessObjects.OrderLine(sysArgs, dbTrans)
 		For Each lineRow As DispatchRequestDataSet.DispatchRequestLineRow In dataSource.DispatchRequestLine.Rows
 			If CancelImport Then
@@ -56,9 +54,7 @@ Public Class DispatchRequestLineImport
 
 			If requestRow IsNot Nothing Then
 				_order.OpenRecordByGardeLinRequestIdAndGardeLinConnectionId(requestRow.GardeLinId, requestRow.GardeLinConnectionId)
-				_despatch = _order.Despatches.
-				Where(Function(d) d.SourceFacilityId = If(CInt(facility.ID) = 0, -1, CInt(facility.ID))).
-				FirstOrDefault
+				_despatch = DataImportHelper.FacilityDespatch(_order, facility)
 
 				Dim orderId As Integer = _order.ID
 				' ID 0 means no order matched the request.
@@ -148,7 +144,7 @@ Public Class DispatchRequestLineImport
 		' Obsolete lines are removed only when every imported line succeeded. This also runs
 		' after CancelImport stops the loop early.
 		If errorMessages.Count = 0 Then
-			Dim deleteResult As MethodResult = DeleteObsoleteLines(dataSource, sysArgs, dbTrans)
+			Dim deleteResult As MethodResult = DeleteObsoleteLines(dataSource, sysArgs, dbTrans, facility)
 			If deleteResult.Result <> IMethodResult.MethodResultStatus.Successful Then
 				errorMessages.Add(deleteResult.ErrorMessage)
 			End If
@@ -173,7 +169,7 @@ Public Class DispatchRequestLineImport
 		End If
 		Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 	End Function
-	Private Function DeleteObsoleteLines(ByVal dataSource As DispatchRequestDataSet, ByVal sysArgs As Torvovia.Interfaces.ISystemArguments, ByVal dbTrans As System.Data.Common.DbTransaction) As IMethodResult
+	Private Function DeleteObsoleteLines(ByVal dataSource As DispatchRequestDataSet, ByVal sysArgs As Torvovia.Interfaces.ISystemArguments, ByVal dbTrans As System.Data.Common.DbTransaction, ByVal facility As BusinessObjects.Facility) As IMethodResult
 		Dim errorMessages = New List(Of String)
 
 		Dim filterArguments = New BusinessObjects.Order.FilterArguments
@@ -183,9 +179,7 @@ Public Class DispatchRequestLineImport
 			filterArguments.OrderNumber("=") = requestRow.DispatchRequestNumber
 			filterArguments.GardeLinConnectionId("=") = requestRow.GardeLinConnectionId
 			If _order.OpenRecordByFilterArguments(filterArguments).Result = IMethodResult.MethodResultStatus.Successful Then
-				_despatch = _order.Despatches.
-				Where(Function(d) d.SourceFacilityId = If(CInt(_facility.ID) = 0, -1, CInt(_facility.ID))).
-				FirstOrDefault
+				_despatch = DataImportHelper.FacilityDespatch(_order, facility)
 				Dim lineIds = dataSource.DispatchRequestLine.
 				Where(Function(lineRow) lineRow.DispatchRequestNumber = _order.OrderNumber AndAlso lineRow.GardeLinConnectionId = _order.GardeLinConnectionId).
 				Select(Function(x) x.DispatchRequestLineId).ToList

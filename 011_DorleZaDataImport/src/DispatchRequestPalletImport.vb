@@ -51,7 +51,7 @@ Public Class DispatchRequestPalletImport
             'If no allocations have been provided in the import, remove any allocated pallets that are no longer present.
             For Each requestRow As DispatchRequestDataSet.DispatchRequestRow In dataSource.DispatchRequest
                 _order.OpenRecordByGardeLinRequestIdAndGardeLinConnectionId(requestRow.GardeLinId, requestRow.GardeLinConnectionId)
-                _despatch = _order.Despatches.Where(Function(d) d.SourceFacilityId = If(CInt(facility.ID) = 0, -1, CInt(facility.ID))).FirstOrDefault()
+                _despatch = DataImportHelper.FacilityDespatch(_order, facility)
                 If _order.ID = 0 OrElse _despatch Is Nothing Then
                     Continue For
                 End If
@@ -76,7 +76,7 @@ Public Class DispatchRequestPalletImport
             End If
             Dim validPallets As New List(Of Integer)
             _order.OpenRecordByGardeLinRequestIdAndGardeLinConnectionId(orderRow.GardeLinId, orderRow.GardeLinConnectionId)
-            _despatch = _order.Despatches.Where(Function(d) d.SourceFacilityId = If(CInt(facility.ID) = 0, -1, CInt(facility.ID))).FirstOrDefault
+            _despatch = DataImportHelper.FacilityDespatch(_order, facility)
             Dim orderId As Integer = _order.ID
             ' An ID of 0 means no order was opened for this request.
             If orderId = 0 Then

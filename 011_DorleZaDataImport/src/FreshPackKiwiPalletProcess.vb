@@ -165,7 +165,7 @@ Public Class FreshPackKiwiPalletProcess
                 ValidateProductCodes(productCodes)
 
                 ' now we should generate pack numbers
-                Dim packNumberResult As IMethodResult = DirectCast(GeneratePackNumbers(palletRows), IMethodResult)
+                Dim packNumberResult As IMethodResult = GeneratePackNumbers(palletRows)
                 If packNumberResult.Result <> IMethodResult.MethodResultStatus.Success Then
                     Throw New ApplicationException(packNumberResult.ErrorMessage)
                 End If
@@ -778,7 +778,7 @@ Public Class FreshPackKiwiPalletProcess
     ''' <summary>
     ''' This method generates new pack numbers for the given set of pack rows
     ''' </summary>
-    Private Function GeneratePackNumbers(rows As List(Of DataRow))
+    Private Function GeneratePackNumbers(rows As List(Of DataRow)) As IMethodResult
         ' Failures are caught and returned as a ProcessErrors result rather than thrown.
         Try
             Dim packNumbers As New List(Of String)

@@ -124,10 +124,8 @@ Public Class GardeLinWebApiMasterDataImport
             Finally
                 ImportInProgress = False
             End Try
-
-            ' The in-progress flag only covers the fetch. It is cleared before any record is
-            ' saved.
-            ImportInProgress = False
+            ' The in-progress flag only covers the fetch. The Finally above clears it before any
+            ' record is saved, whether or not the fetch fails.
 
             methodResult = ProcessMasterDataImport(productMasterData)
 

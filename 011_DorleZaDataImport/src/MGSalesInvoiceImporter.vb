@@ -141,7 +141,6 @@ methodExit:
 
         Loop
 
-        salesImporterStreamReader.Dispose()
         Return dt
         End Using
     End Function

@@ -677,7 +677,7 @@ Public Class ProductFileImporter
                         Function(f) f.Name)
 
         Dim errorsExist As Boolean = False
-        Dim lineNumber As Integer = 2
+        Dim lineNumber As Integer
         Dim rowIndex As Integer = 0
 
         'Validate Product Data
@@ -962,7 +962,7 @@ Public Class ProductFileImporter
 
         Try
             Dim result As IMethodResult
-            Dim lineNumber As Integer = 2
+            Dim lineNumber As Integer
             Dim rowIndex As Integer = 0
 
             ' The cache is started after the transaction begins and committed only after

@@ -33,36 +33,19 @@ Public Class CustomPalletCardReportFormatFactory
 
             Case BusinessObjects.CustomPalletCardReportFormat.CustomPalletCardReportFormatIndex.TalveVik
 
-                Using ms As New MemoryStream
-                    ' The parameterless constructor is used because only the layout is
-                    ' serialized, and no system arguments or card format are needed for that.
-                    Using rep As New TalveVikPalletCard
-                        rep.SaveLayout(ms)
-                    End Using
-                    ' ToArray copies the whole stream whatever its position, so the stream
-                    ' does not need rewinding after SaveLayout.
-                    CustomPalletCardFormatLayout = Convert.ToBase64String(ms.ToArray())
-                End Using
+                ' The parameterless constructors are used because only the layout is serialized,
+                ' and no system arguments or card format are needed for that.
+                CustomPalletCardFormatLayout = LayoutAsBase64(New TalveVikPalletCard)
 
             ' Both overflow variants share one layout. The overflow flag only changes how
             ' GetCustomPalletCardReport constructs the report.
             Case BusinessObjects.CustomPalletCardReportFormat.CustomPalletCardReportFormatIndex.SelriVelOverflowAllowed, BusinessObjects.CustomPalletCardReportFormat.CustomPalletCardReportFormatIndex.SelriVelOverflowNotAllowed
 
-                Using ms As New MemoryStream
-                    Using rep As New SelriVelPalletCard
-                        rep.SaveLayout(ms)
-                    End Using
-                    CustomPalletCardFormatLayout = Convert.ToBase64String(ms.ToArray())
-                End Using
+                CustomPalletCardFormatLayout = LayoutAsBase64(New SelriVelPalletCard)
 
             Case BusinessObjects.CustomPalletCardReportFormat.CustomPalletCardReportFormatIndex.DisplayWithPacks
 
-                Using ms As New MemoryStream
-                    Using rep As New FullWithPacksPalletCard
-                        rep.SaveLayout(ms)
-                    End Using
-                    CustomPalletCardFormatLayout = Convert.ToBase64String(ms.ToArray())
-                End Using
+                CustomPalletCardFormatLayout = LayoutAsBase64(New FullWithPacksPalletCard)
 
             Case Else
 
@@ -109,5 +92,20 @@ Public Class CustomPalletCardReportFormatFactory
     End Function
 
 #End Region
+
+    ''' <summary>
+    ''' Saves the report's layout and returns it base-64 encoded. The report is disposed once its
+    ''' layout is saved.
+    ''' </summary>
+    Private Shared Function LayoutAsBase64(rep As XtraReport) As String
+        Using ms As New MemoryStream
+            Using rep
+                rep.SaveLayout(ms)
+            End Using
+            ' ToArray copies the whole stream whatever its position, so the stream does not need
+            ' rewinding after SaveLayout.
+            Return Convert.ToBase64String(ms.ToArray())
+        End Using
+    End Function
 
 End Class

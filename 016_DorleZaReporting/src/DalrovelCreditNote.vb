@@ -54,7 +54,7 @@ Public Class DalrovelCreditNote
         For Each row As DataRow In creditNote.Rows
             Dim prefix As String = String.Format("Invoice No. {0}: ", row("OrderNumber"))
             If Not row("InternalProductDescription").ToString().StartsWith(prefix, StringComparison.Ordinal) Then
-                row("InternalProductDescription") = String.Format("Invoice No. {0}: {1}", row("OrderNumber"), row("InternalProductDescription"))
+                row("InternalProductDescription") = prefix & row("InternalProductDescription").ToString()
             End If
         Next
         DataSource = creditNote

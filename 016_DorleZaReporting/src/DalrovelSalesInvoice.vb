@@ -61,23 +61,7 @@ Partial Public Class DalrovelSalesInvoice
     Public Sub New(sysArgs As Torvovia.Interfaces.ISystemArguments)
         InitializeComponent()
         _sysArgs = sysArgs
-
-        ' _gstPercent stays 0 when the mode is eNoGST or no rate record opens, so GST lines then
-        ' print 0 and add nothing.
-        Dim m = AppReg(_sysArgs)
-        If m.GSTMode <> DorleZa.Interfaces.EnumGSTMode.eNoGST Then
-            'load the GST for date of invoice
-            Dim gst As New GSTRate(_sysArgs)
-            Dim fa As New GSTRate.FilterArguments
-            ' This is only a starting rate; each line reloads the rate valid on the invoice's own
-            ' date before it is used.
-            fa.StartDate("<") = Now
-            fa.EndDate(">") = Now
-            Dim mr = gst.OpenRecordByFilterArguments(fa)
-            If mr.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.eSuccess Then
-                _gstPercent = gst.Rate
-            End If
-        End If
+        ' _gstPercent is loaded per invoice date by LoadGstPercent before each line uses it.
     End Sub
 #End Region
 
@@ -145,11 +129,13 @@ Partial Public Class DalrovelSalesInvoice
     Private Sub Detail_BeforePrint(sender As Object, e As PrintEventArgs) Handles GroupHeader3.BeforePrint
         ' Line value is the group's summed quantity times unit price. For example, 10 at 2.50 is
         ' 25.00, and at a 10 percent rate GST adds 2.50 for 27.50.
-        Dim qty = CType(DataSource, DataTable).AsEnumerable().Where(Function(r) Equals(r("ProductCode"), GetCurrentColumnValue("ProductCode")) AndAlso Equals(r("ProductDescription"), GetCurrentColumnValue("ProductDescription")) AndAlso Equals(r("PricePerUnit"), GetCurrentColumnValue("PricePerUnit")) AndAlso Equals(r("GSTApplicable"), GetCurrentColumnValue("GSTApplicable"))).Sum(Function(r) CDec(r("Quantity")))
-        Dim val = qty * CDec(GetCurrentColumnValue("PricePerUnit"))
+        Dim code = GetCurrentColumnValue("ProductCode"), desc = GetCurrentColumnValue("ProductDescription")
+        Dim price = GetCurrentColumnValue("PricePerUnit"), gstApplicable = GetCurrentColumnValue("GSTApplicable")
+        Dim qty = CType(DataSource, DataTable).AsEnumerable().Where(Function(r) Equals(r("ProductCode"), code) AndAlso Equals(r("ProductDescription"), desc) AndAlso Equals(r("PricePerUnit"), price) AndAlso Equals(r("GSTApplicable"), gstApplicable)).Sum(Function(r) CDec(r("Quantity")))
+        Dim val = qty * CDec(price)
         Dim gst = 0D
         LoadGstPercent(CDate(GetCurrentColumnValue("SalesInvoiceDate")))
-        If CBool(GetCurrentColumnValue("GSTApplicable")) Then
+        If CBool(gstApplicable) Then
             lblGSTPercent.Text = String.Format("{0}", _gstPercent)
             ' _gstPercent holds a percentage, hence the division by 100.
             gst = val * (_gstPercent / 100)

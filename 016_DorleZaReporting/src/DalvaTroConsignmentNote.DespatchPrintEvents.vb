@@ -89,6 +89,9 @@ Partial Public Class DalvaTroConsignmentNote
     End Sub
 
     Private Sub lblPalletInd1_BeforePrint(sender As Object, e As PrintEventArgs) Handles lblPalletInd1.BeforePrint
+        ' The cells are reused for every row, so both start blank; at most one gets a code below.
+        lblPalletInd1.Text = ""
+        lblPalletInd2.Text = ""
         Dim p As New Pallet(_sysArgs)
         If p.OpenRecordByPalletNumber(CType(GetCurrentColumnValue("PalletNumber"), String)).Result = IMethodResult.MethodResultStatus.Success Then
             Dim pi1 As New PalletToPalletIndicator(_sysArgs)
@@ -106,14 +109,8 @@ Partial Public Class DalvaTroConsignmentNote
                 Else
                     lblPalletInd2.Text = ""
                 End If
-            Else
-                lblPalletInd1.Text = ""
-                lblPalletInd2.Text = ""
             End If
             pi1 = Nothing
-        Else
-            lblPalletInd1.Text = ""
-            lblPalletInd2.Text = ""
         End If
     End Sub
 

@@ -59,8 +59,9 @@ Public Class DeclarationOfConformityVeldeRix
             ' Blank and repeated declarations are skipped, so rows sharing a declaration list it
             ' once. The list is a field, so each footer print adds to what earlier pages
             ' collected.
-            If Not IsDBNull(row("AdditionalDeclaration")) AndAlso Not String.IsNullOrEmpty(row("AdditionalDeclaration")) AndAlso Not _additionalDeclarations.Contains(row("AdditionalDeclaration")) Then
-                _additionalDeclarations.Add(row("AdditionalDeclaration"))
+            Dim declaration = Convert.ToString(row("AdditionalDeclaration"))
+            If Not String.IsNullOrEmpty(declaration) AndAlso Not _additionalDeclarations.Contains(declaration) Then
+                _additionalDeclarations.Add(declaration)
             End If
         Next
 

@@ -171,7 +171,8 @@ Partial Public Class DespatchInvoiceNote
 
             ' The care-of line is joined into the format text itself, and only when it is not
             ' empty.
-            Dim careof As String = If(Not IsDBNull(drCurrent("CareOf")) AndAlso drCurrent("CareOf") <> "", drCurrent("CareOf") & vbCrLf, "")
+            Dim careof As String = Convert.ToString(drCurrent("CareOf"))
+            If careof <> "" Then careof &= vbCrLf
 
             Dim sFormat As String = "{0}" & vbCrLf & careof &
                                     "{1} {2}" & vbCrLf &

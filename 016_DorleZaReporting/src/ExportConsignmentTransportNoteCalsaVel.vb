@@ -315,13 +315,11 @@ Partial Public Class ExportConsignmentTransportNoteCalsaVel
 
         With orderMarketer
 
-            Dim formattedAddress As List(Of String) = .ReportAddress.Split(New String() {vbCrLf}, StringSplitOptions.None).ToList
-
             ' Every CRLF-separated address line is appended, in order.
-            For index As Integer = 0 To formattedAddress.Count - 1 Step 1
+            For Each addressLine In .ReportAddress.Split(New String() {vbCrLf}, StringSplitOptions.None)
                 ' Text is appended to whatever the label already holds, so running this more than
                 ' once repeats the address.
-                lblOrgAddress.Text += String.Format("{0} ", formattedAddress(index))
+                lblOrgAddress.Text += String.Format("{0} ", addressLine)
             Next
 
             ' The phone label is replaced rather than appended, unlike the address label.

@@ -63,8 +63,7 @@ Public Class MasterPurchaseOrderRiceOperationalCostSubReport
             Dim txtbox As XrTableCell = CType(sender, XrTableCell)
             ' Text that does not convert to Decimal leaves the cell as bound.
             Dim value As Decimal = txtbox.Text
-            txtbox.Text = String.Format("{0:n2}", value)
-            If txtbox Is lblRowUnitPrice Then lblRowUnitPrice.Text = String.Format("{0:n3}", value)
+            txtbox.Text = String.Format(If(txtbox Is lblRowUnitPrice, "{0:n3}", "{0:n2}"), value)
         Catch ex As Exception
             'do nothing here
         End Try

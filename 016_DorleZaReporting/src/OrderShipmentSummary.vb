@@ -83,18 +83,13 @@ Public Class OrderShipmentSummary
         ' this cast; the footer relies on the same rule.
         Dim dt As DataTable = CType(Me.DataSource, DataTable)
         Dim Date_dropped As Date
-        If dt.Rows.Count > 0 Then
+        Dim result = dt.AsEnumerable().Where(Function(d) Not d.IsNull("EstDepartureDate")).OrderByDescending(Function(d) d("EstDepartureDate")).ToList()
 
-            Dim result = dt.AsEnumerable().Where(Function(d) Not d.IsNull("EstDepartureDate")).OrderByDescending(Function(d) d("EstDepartureDate"))
-
-            ' Rows are sorted latest first, so Last gives the earliest estimated departure; for
-            ' example, day 3 and day 10 print day 3.
-            If result.Any() Then
-                Date_dropped = result.Select(Function(s) CDate(s("EstDepartureDate"))).Last
-                Me.lblETD.Text = Date_dropped.ToShortDateString
-            Else
-                Me.lblETD.Text = ""
-            End If
+        ' Rows are sorted latest first, so Last gives the earliest estimated departure; for
+        ' example, day 3 and day 10 print day 3.
+        If result.Any() Then
+            Date_dropped = result.Select(Function(s) CDate(s("EstDepartureDate"))).Last
+            Me.lblETD.Text = Date_dropped.ToShortDateString
         Else
             Me.lblETD.Text = ""
         End If

@@ -41,10 +41,12 @@ Public Class PoolBankingExportTests
         second.OpenRecordByFilterArguments(New PaymentInvoice.FilterArguments With {.InvoiceNumber = "GP-1002"}).ThrowIfError()
         Dim lines = File.ReadAllLines(Path.Combine(folder, second.ExportedFile))
         Assert.Equal(2, lines.Length)
-        Assert.StartsWith("Packhouse Ltd,", lines.Single(Function(l) l.Contains(",GP-1001,")))
-        Assert.Contains(",010123012345600,85000,POOL1,SUP1,GP-1001,", lines.Single(Function(l) l.Contains(",GP-1001,")))
-        Assert.StartsWith("Packhouse Two,", lines.Single(Function(l) l.Contains(",GP-1002,")))
-        Assert.Contains(",030200765432101,50000,POOL2,SUP1,GP-1002,", lines.Single(Function(l) l.Contains(",GP-1002,")))
+        Dim lineOne = lines.Single(Function(l) l.Contains(",GP-1001,"))
+        Assert.StartsWith("Packhouse Ltd,", lineOne)
+        Assert.Contains(",010123012345600,85000,POOL1,SUP1,GP-1001,", lineOne)
+        Dim lineTwo = lines.Single(Function(l) l.Contains(",GP-1002,"))
+        Assert.StartsWith("Packhouse Two,", lineTwo)
+        Assert.Contains(",030200765432101,50000,POOL2,SUP1,GP-1002,", lineTwo)
 
         ' The pool's banking code without an originator name stops the export, naming the code.
         sysArgs.Db.ExecuteNonQuery(sysArgs.Db.GetSqlStringCommand("UPDATE [dbo].[OnlineBankingCode] SET [OriginatorName] = ''"))

@@ -12,27 +12,9 @@ Public Class PalletTypeSubReportTests
 
     <Fact>
     Public Sub ConsignmentNotePalletTypeBreakdownPrintsOneCountedLinePerPalletTypeAndGrade()
-        Dim dt As New DataTable("vw_DeliveryDocket")
-        dt.Columns.Add("PalletNumber", GetType(String))
-        dt.Columns.Add("PalletTypeCode", GetType(String))
-        dt.Columns.Add("PalletTypeDescription", GetType(String))
-        dt.Columns.Add("GradeId", GetType(Integer))
-        dt.Columns.Add("GradeDescription", GetType(String))
-        dt.Columns.Add("Quantity", GetType(Integer))
-        dt.Rows.Add("900001", "CHEP", "Chep Pallet", 1, "Class 1", 60)
-        dt.Rows.Add("900002", "CHEP", "Chep Pallet", 1, "Class 1", 48)
-        dt.Rows.Add("900003", "LOSCAM", "Loscam Pallet", 2, "Class 2", 30)
-
-        ' As ConsignmentTransportNoteCalsaVel's ReportFooter does it.
-        Dim subReport As DeliveryDocketPalletTypeSubReport = New DeliveryDocketPalletTypeSubReport()
-        subReport.DataSource = dt
-        subReport.CreateDocument()
-        Dim output As String
-        Using ms As New MemoryStream()
-            subReport.ExportToText(ms)
-            output = System.Text.Encoding.UTF8.GetString(ms.ToArray())
-        End Using
-        Dim lines = output.Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) l.Trim()).ToList()
+        Dim lines = PrintedLines({"900001", "CHEP", "Chep Pallet", 1, "Class 1", 60},
+                                 {"900002", "CHEP", "Chep Pallet", 1, "Class 1", 48},
+                                 {"900003", "LOSCAM", "Loscam Pallet", 2, "Class 2", 30})
 
         Assert.Contains("Chep Pallet - Class 1" & vbTab & "2", lines)
         Assert.Contains("Loscam Pallet - Class 2" & vbTab & "1", lines)
@@ -41,6 +23,16 @@ Public Class PalletTypeSubReportTests
 
     <Fact>
     Public Sub EachGradeOfOnePalletTypeCountsOnlyItsOwnPallets()
+        Dim lines = PrintedLines({"900001", "CHEP", "Chep Pallet", 1, "Class 1", 60},
+                                 {"900002", "CHEP", "Chep Pallet", 2, "Class 2", 48},
+                                 {"900003", "CHEP", "Chep Pallet", 2, "Class 2", 30})
+
+        Assert.Contains("Chep Pallet - Class 1" & vbTab & "1", lines)
+        Assert.Contains("Chep Pallet - Class 2" & vbTab & "2", lines)
+    End Sub
+
+    ''' <summary>The subreport's printed lines for vw_DeliveryDocket rows (PalletNumber, PalletTypeCode, PalletTypeDescription, GradeId, GradeDescription, Quantity).</summary>
+    Private Shared Function PrintedLines(ParamArray rows As Object()()) As List(Of String)
         Dim dt As New DataTable("vw_DeliveryDocket")
         dt.Columns.Add("PalletNumber", GetType(String))
         dt.Columns.Add("PalletTypeCode", GetType(String))
@@ -48,22 +40,17 @@ Public Class PalletTypeSubReportTests
         dt.Columns.Add("GradeId", GetType(Integer))
         dt.Columns.Add("GradeDescription", GetType(String))
         dt.Columns.Add("Quantity", GetType(Integer))
-        dt.Rows.Add("900001", "CHEP", "Chep Pallet", 1, "Class 1", 60)
-        dt.Rows.Add("900002", "CHEP", "Chep Pallet", 2, "Class 2", 48)
-        dt.Rows.Add("900003", "CHEP", "Chep Pallet", 2, "Class 2", 30)
-
-        Dim subReport As DeliveryDocketPalletTypeSubReport = New DeliveryDocketPalletTypeSubReport()
+        For Each r In rows
+            dt.Rows.Add(r)
+        Next
+        ' As ConsignmentTransportNoteCalsaVel's ReportFooter does it.
+        Dim subReport As New DeliveryDocketPalletTypeSubReport()
         subReport.DataSource = dt
         subReport.CreateDocument()
-        Dim output As String
         Using ms As New MemoryStream()
             subReport.ExportToText(ms)
-            output = System.Text.Encoding.UTF8.GetString(ms.ToArray())
+            Return System.Text.Encoding.UTF8.GetString(ms.ToArray()).Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) l.Trim()).ToList()
         End Using
-        Dim lines = output.Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries).Select(Function(l) l.Trim()).ToList()
-
-        Assert.Contains("Chep Pallet - Class 1" & vbTab & "1", lines)
-        Assert.Contains("Chep Pallet - Class 2" & vbTab & "2", lines)
-    End Sub
+    End Function
 
 End Class

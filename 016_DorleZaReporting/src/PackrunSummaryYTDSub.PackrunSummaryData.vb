@@ -119,9 +119,9 @@ Partial Public Class PackrunSummaryYTDSub
         If Class1DT.Count > 0 AndAlso totalBins > 0 Then
             ' The heading takes the grade description from the first class 1 row only.
             lblClass1.Text = String.Format("{0} Trays per Bin ", Class1DT.AsEnumerable.Select(Function(s) s.Item("GradeDescription")).First)
-            ' CInt rounds each row's TCEs to a whole number before summing. For example, 90 TCEs
+            ' Each row's TCEs are summed as decimals. For example, 90 TCEs
             ' over 30 bins shows 3.0.
-            lblClass1Tces.Text = Format(Class1DT.Sum(Function(y) CInt(y("TCEs"))) / totalBins, "#0.0")
+            lblClass1Tces.Text = Format(Class1DT.Sum(Function(y) y.NzDec("TCEs")) / totalBins, "#0.0")
         Else
             lblClass1Tces.Text = CStr(0)
         End If
@@ -130,7 +130,7 @@ Partial Public Class PackrunSummaryYTDSub
 
         If Class2DT.Count > 0 AndAlso totalBins > 0 Then
             lblClass2.Text = String.Format("{0} Trays per Bin ", Class2DT.AsEnumerable.Select(Function(s) s.Item("GradeDescription")).First)
-            lblClass2Tces.Text = Format(Class2DT.Sum(Function(y) CInt(y("TCEs"))) / totalBins, "#0.0")
+            lblClass2Tces.Text = Format(Class2DT.Sum(Function(y) y.NzDec("TCEs")) / totalBins, "#0.0")
         Else
             lblClass2Tces.Text = CStr(0)
         End If

@@ -10,6 +10,8 @@ Partial Public Class PackrunSummaryYTDSub
     Inherits DevExpress.XtraReports.UI.XtraReport
 
     Dim _reportTitle As String = ""
+    Dim _unitsForeColor As Color
+    Dim _ytdUnitsForeColor As Color
 
     Friend WithEvents lblSummaryPercentage As DevExpress.XtraReports.UI.XRTableCell
     Friend WithEvents lblYtdTotalTrays As DevExpress.XtraReports.UI.XRTableCell
@@ -193,6 +195,8 @@ Partial Public Class PackrunSummaryYTDSub
 
         ' This call is required by the designer.
         InitializeComponent()
+        _unitsForeColor = lblUnits.ForeColor
+        _ytdUnitsForeColor = lblYtdUnits.ForeColor
         _packrunIds = packrunIds
         mSysArgs = sysArgs
         LoadCombinedPackoutReportData(packrunIds, batchCodes, reportMode, ytdStartDate)
@@ -230,6 +234,9 @@ Partial Public Class PackrunSummaryYTDSub
         If GetCurrentColumnValue("IsWaste") Then
             lblUnits.ForeColor = Color.White
             lblYtdUnits.ForeColor = Color.White
+        Else
+            lblUnits.ForeColor = _unitsForeColor
+            lblYtdUnits.ForeColor = _ytdUnitsForeColor
         End If
     End Sub
 

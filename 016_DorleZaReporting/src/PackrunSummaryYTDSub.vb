@@ -135,7 +135,9 @@ Partial Public Class PackrunSummaryYTDSub
                 _rejectTrays = ReportHelper.GetDalvatroPackoutProductWeight(mSysArgs, GetCurrentColumnValue("PackrunId"))
 
                 Dim currentWeight = (From x In grp Select x.NzDec("PackedWeight")).Sum()
-                Dim tces = currentWeight / _rejectTrays
+                ' Each packrun's weight is divided by that packrun's own packout product weight.
+                Dim tces = (From pr In grp.GroupBy(Function(x) x("PackrunId"))
+                            Select (From x In pr Select x.NzDec("PackedWeight")).Sum() / ReportHelper.GetDalvatroPackoutProductWeight(mSysArgs, pr.Key)).Sum()
 
                 tmpTces += tces
                 tmpKgs += currentWeight

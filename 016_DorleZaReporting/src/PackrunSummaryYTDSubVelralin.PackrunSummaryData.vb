@@ -38,12 +38,14 @@ Partial Public Class PackrunSummaryYTDSubVelralin
             filters.TippedPackrunId("=") = packrun.ID
             Dim palletUnits As DataTable = New Pallet(mSysArgs).FetchTippedPalletDisplay(filters, False)
             ' A pallet can span several rows, so pallets are counted by distinct number.
-            totalPalletUnits += palletUnits.AsEnumerable.Select(Function(s) s("Pallet Number")).Distinct.Count
-            totalTrayNetWeight += palletUnits.AsEnumerable.Sum(Function(s) s.NzDec("NetWeight"))
+            Dim packrunPalletUnits As Decimal = palletUnits.AsEnumerable.Select(Function(s) s("Pallet Number")).Distinct.Count
+            Dim packrunTrayNetWeight As Decimal = palletUnits.AsEnumerable.Sum(Function(s) s.NzDec("NetWeight"))
+            totalPalletUnits += If(packrunPalletUnits > 0, packrunPalletUnits, packrun.TippedQuantity)
+            totalTrayNetWeight += If(packrunTrayNetWeight > 0, packrunTrayNetWeight, packrun.Inweight)
         Next
 
-        ' Pallet counts and net weights are summed over every packrun, so one tipped pallet
-        ' anywhere replaces the bin total for all packruns, not only its own.
+        ' Each packrun contributes its pallet count and net weight when it has tipped pallets,
+        ' and its own tipped quantity and in-weight otherwise.
         If totalPalletUnits > 0 Then
             totalUnits = totalPalletUnits
         End If
@@ -69,7 +71,7 @@ Partial Public Class PackrunSummaryYTDSubVelralin
 
         ' The date comes from the last packrun opened in the loop, which is the last distinct
         ' PackrunId in row order.
-        lblYtdComment.Text = $"YTD includes data for product packed prior to {packrun.StartDateTime.ToShortDateString}"
+        lblYtdComment.Text = $"YTD includes data for product packed prior to {packrun?.StartDateTime.ToShortDateString}"
 
         Dim classOne = ds.AsEnumerable().Where(Function(x) x("isWaste") = False)
         Dim TCEsClassOne = classOne.Sum(Function(x) x.NzDec("PackedWeight"))
@@ -81,9 +83,9 @@ Partial Public Class PackrunSummaryYTDSubVelralin
         If gradeOneData.Count > 0 AndAlso totalUnits > 0 Then
             ' The heading takes the grade description from the first matching row.
             lblClass1.Text = String.Format("{0} Trays per Bin ", gradeOneData.AsEnumerable.Select(Function(s) s("GradeDescription")).First)
-            ' Each row's TCEs is rounded to a whole number by CInt before the sum is divided by
+            ' The rows' TCEs are summed as decimals before the sum is divided by
             ' the bin count.
-            lblClass1Tces.Text = Format(CDec(gradeOneData.Sum(Function(y) CInt(y("TCEs")))) / totalUnits, "#0.0")
+            lblClass1Tces.Text = Format(CDec(gradeOneData.Sum(Function(y) y.NzDec("TCEs"))) / totalUnits, "#0.0")
 
             lblSummaryClass1Tces.Text = Format(gradeOneData.Sum(Function(y) y.NzDec("ProductTCEs")), "#,0.0")
             lblSummaryClass1AvgSize.Text = Format(calculateAverageSize(gradeOneData.CopyToDataTable()), "#0.0")
@@ -96,7 +98,7 @@ Partial Public Class PackrunSummaryYTDSubVelralin
         Dim gradeTwoData = From x In ds Where CStr(x("ReportingCode")) = "2"
         If gradeTwoData.Count > 0 AndAlso totalUnits > 0 Then
             lblClass2.Text = String.Format("{0} Trays per Bin ", gradeTwoData.AsEnumerable.Select(Function(s) s("GradeDescription")).First)
-            lblClass2Tces.Text = Format(CDec(gradeTwoData.Sum(Function(y) CInt(y("TCEs")))) / totalUnits, "#0.0")
+            lblClass2Tces.Text = Format(CDec(gradeTwoData.Sum(Function(y) y.NzDec("TCEs"))) / totalUnits, "#0.0")
         Else
             lblClass2Tces.Text = 0
         End If
@@ -104,7 +106,7 @@ Partial Public Class PackrunSummaryYTDSubVelralin
         Dim gradeThreeData = From x In ds Where CStr(x("ReportingCode")) = "3"
         If gradeThreeData.Count > 0 AndAlso totalUnits > 0 Then
             lblClass3.Text = String.Format("{0} Trays per Bin ", gradeThreeData.AsEnumerable.Select(Function(s) s("GradeDescription")).First)
-            lblClass3Tces.Text = Format(CDec(gradeThreeData.Sum(Function(y) CInt(y("TCEs")))) / totalUnits, "#0.0")
+            lblClass3Tces.Text = Format(CDec(gradeThreeData.Sum(Function(y) y.NzDec("TCEs"))) / totalUnits, "#0.0")
         Else
             lblClass3Tces.Text = 0
         End If
@@ -133,9 +135,9 @@ Partial Public Class PackrunSummaryYTDSubVelralin
             Dim MMCountMin = dr.NzInt("MMCountMin")
             Dim MMCountMax = dr.NzInt("MMCountMax")
 
-            ' Held as Integer, so an odd min+max such as 61 and 70 gives 65.5, which rounds to 66
-            ' (half to even).
-            Dim AvgSize As Integer
+            ' Held as Decimal, so an odd min+max such as 61 and 70 gives 65.5
+            ' exactly.
+            Dim AvgSize As Decimal
             ' A zero max means the count has a single size, so the min is used alone.
             If MMCountMax = 0 Then
                 AvgSize = MMCountMin

@@ -79,8 +79,8 @@ Partial Public Class PackrunSummaryYTDSubVelralin
 
         If class1Data.Count > 0 AndAlso binsReceived > 0 Then
             ' Trays per bin is class TCEs over bins received. For example, 450 TCEs over 30 bins
-            ' gives 15.0. CInt rounds each row's TCEs to a whole number first.
-            lblYtdClass1Tces.Text = Format((class1Data.Select(Function(y) CInt(y("TCEs"))).Sum / binsReceived), "#0.0")
+            ' gives 15.0.
+            lblYtdClass1Tces.Text = Format((class1Data.Select(Function(y) y.NzDec("TCEs")).Sum / binsReceived), "#0.0")
             lblYtdSummaryClass1Tces.Text = Format(class1Data.Select(Function(y) y.NzDec("ProductTCEs")).Sum, "#,0.0")
             ' Count > 0 above keeps CopyToDataTable from getting an empty sequence.
             lblYtdSummaryClass1AvgSize.Text = Format(calculateAverageSize(class1Data.CopyToDataTable), "#0.0")
@@ -92,14 +92,14 @@ Partial Public Class PackrunSummaryYTDSubVelralin
 
         Dim class2Data = From x In _ytdData Where CStr(x("ReportingCode")) = "2"
         If class2Data.Count > 0 AndAlso binsReceived > 0 Then
-            lblYtdClass2Tces.Text = Format((class2Data.Select(Function(y) CInt(y("TCEs"))).Sum / binsReceived), "#0.0")
+            lblYtdClass2Tces.Text = Format((class2Data.Select(Function(y) y.NzDec("TCEs")).Sum / binsReceived), "#0.0")
         Else
             lblYtdClass2Tces.Text = 0
         End If
 
         Dim class3Data = From x In _ytdData Where CStr(x("ReportingCode")) = "3"
         If class3Data.Count > 0 AndAlso binsReceived > 0 Then
-            lblYtdClass3Tces.Text = Format((class3Data.Select(Function(y) CInt(y("TCEs"))).Sum / binsReceived), "#0.0")
+            lblYtdClass3Tces.Text = Format((class3Data.Select(Function(y) y.NzDec("TCEs")).Sum / binsReceived), "#0.0")
         Else
             lblYtdClass3Tces.Text = 0
         End If

@@ -63,11 +63,11 @@ Partial Public Class PackrunSummaryYTDSubVelralin
     Public Sub New(sysArgs As Torvovia.Interfaces.ISystemArguments, ytdData As DataTable)
         InitializeComponent()
         mSysArgs = sysArgs
-        ' Only standard packruns are kept for the year-to-date figures. CopyToDataTable throws
-        ' InvalidOperationException when no row matches, so a table without any standard
-        ' packrun fails here while the report is being built, not when it prints. Each row
+        ' Only standard packruns are kept for the year-to-date figures. When no row matches,
+        ' an empty table with the same columns is kept instead. Each row
         ' must have a PackrunTypeID column.
-        _ytdData = ytdData.AsEnumerable().Where(Function(w) w("PackrunTypeID") = PackrunTypeIndex.Standard).CopyToDataTable()
+        Dim standardRows = ytdData.AsEnumerable().Where(Function(w) w("PackrunTypeID") = PackrunTypeIndex.Standard)
+        _ytdData = If(standardRows.Any(), standardRows.CopyToDataTable(), ytdData.Clone())
     End Sub
     Private Sub PackrunSummaryYTDSub_BeforePrint(sender As Object, e As Drawing.Printing.PrintEventArgs) Handles Me.BeforePrint
 

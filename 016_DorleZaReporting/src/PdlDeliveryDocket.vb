@@ -48,11 +48,12 @@ Public Class PdlDeliveryDocket
     Private Sub InitReport()
         Try
             Dim D As New Despatch(mSysArgs)
-            ' On failure the error is shown and DataSource stays unset, so the header's cast and
-            ' first-row reads will then fail.
+            ' On failure the error is shown and raised again, so no docket is built (or emailed)
+            ' without its data.
             Me.DataSource = D.GetReportSourceForDeliveryDocket(DespatchID)
         Catch ex As Exception
             mSysArgs.ShowErr(Me, ex)
+            Throw
         End Try
     End Sub
 

@@ -917,7 +917,7 @@ Partial Class ProfitAndLossReport
         '
         'GroupFooter1
         '
-        Me.GroupFooter1.Controls.AddRange(New DevExpress.XtraReports.UI.XRControl() {Me.GroupFooter1FieldTable0})
+        Me.GroupFooter1.Controls.AddRange(New DevExpress.XtraReports.UI.XRControl() {Me.GroupFooter1FieldTable0, Me.GroupFooter1XrLine})
         Me.GroupFooter1.Height = 22
         Me.GroupFooter1.Level = -1
         Me.GroupFooter1.Name = "GroupFooter1"

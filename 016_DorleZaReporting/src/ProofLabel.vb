@@ -38,7 +38,6 @@ Public Class ProofLabel
 
         ' With RowsPerPage zero or less, page breaks are left unchanged.
         If RowsPerPage > 0 Then
-            RecordCount += 1
             ' The counter resets every RowsPerPage × MultiColumnCount records; for example, 3 rows
             ' and 2 columns resets after 6 labels.
             If RecordCount = RowsPerPage * MultiColumnCount Then
@@ -47,6 +46,7 @@ Public Class ProofLabel
             Else
                 Detail.PageBreak = PageBreak.None
             End If
+            RecordCount += 1
         End If
     End Sub
 

@@ -1036,7 +1036,7 @@ Public Class ReportHelper
                 .DataSource = dtDespatchInvoice
                 .Name = If(dtDespatchInvoice.Rows.Count > 0, $"Packing_Slip_{dtDespatchInvoice.Rows(0)("DespatchRef")}_{Now:ddMMyyyy}", "")
                 .PaperKind = Registry.AppReg(sysArgs).DefaultPaperKind
-                OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, invoiceTypeId, report).ThrowIfError()
+                OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, invoiceTypeId, packingSlipReport).ThrowIfError()
                 .CreateDocument()
 
             End With
@@ -1203,7 +1203,7 @@ Public Class ReportHelper
         End If
 
         report.PaperKind = Registry.AppReg(sysArgs).DefaultPaperKind
-        OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, CInt(despatch.ID), report).ThrowIfError()
+        OnGenerateReport(sysArgs, BusinessObjects.InvoiceType.InvoiceTypeIndex.SalesInvoice, CInt(despatch.GetSalesInvoiceId), report).ThrowIfError()
 
         report.CreateDocument()
         Return report

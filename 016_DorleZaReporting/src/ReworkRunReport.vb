@@ -98,7 +98,7 @@ Public Class ReworkRunReport
     Private Sub xrRTInstructions_BeforePrint(sender As Object, e As System.Drawing.Printing.PrintEventArgs) Handles xrRTInstructions.BeforePrint
 
         ' Create an instance of the RichEditControl component.
-        Dim editor = New RichEditControl()
+        Using editor = New RichEditControl()
         ' Load the RTF content into the instance.
         editor.RtfText = xrRTInstructions.Rtf
 
@@ -110,6 +110,7 @@ Public Class ReworkRunReport
             pbInstructions.Visible = False
             e.Cancel = True
         End If
+        End Using
 
     End Sub
 End Class

@@ -89,8 +89,8 @@ Partial Public Class RiceBillOfLading
         Dim df As DataRow = CType(DataSource, DataTable).Rows(0)
 
         'TEMPERATURE RANGE PRECISION NOT TO EXCEED ONE DECIMAL PLACE
-        Dim minTempDec As Decimal = (df.NzDec("MinTemp") Mod 1) * 100
-        Dim maxTempDec As Decimal = (df.NzDec("MaxTemp") Mod 1) * 100
+        Dim minTempDec As Decimal = Math.Abs((df.NzDec("MinTemp") Mod 1) * 100)
+        Dim maxTempDec As Decimal = Math.Abs((df.NzDec("MaxTemp") Mod 1) * 100)
 
         ' Whole-number temperatures sum to zero here and keep the designer format.
         If minTempDec + maxTempDec > 0 Then

@@ -144,9 +144,9 @@ Partial Public Class RiceInwardsReceiptReport
         Dim dt As DataTable
         ' DataSource must hold a DataTable by print time, or the cast throws.
         dt = CType(DataSource, DataTable)
-        ' Adding the column fails if the table already has "PalletIndicators", so this handler
-        ' must run only once per data table.
-        dt.Columns.Add(palletColumn)
+        ' The column is added only if the table does not already have "PalletIndicators", so this
+        ' handler may run more than once per data table.
+        If Not dt.Columns.Contains("PalletIndicators") Then dt.Columns.Add(palletColumn)
 
         For Each dr As DataRow In dt.Rows
 

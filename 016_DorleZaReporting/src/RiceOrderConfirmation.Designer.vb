@@ -840,7 +840,7 @@ Partial Class RiceOrderConfirmation
         Me.lblEstWeightTotal.Name = "lblEstWeightTotal"
         Me.lblEstWeightTotal.StylePriority.UseFont = False
         Me.lblEstWeightTotal.StylePriority.UseTextAlignment = False
-        XrSummary4.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary4.Running = DevExpress.XtraReports.UI.SummaryRunning.Group
         Me.lblEstWeightTotal.Summary = XrSummary4
         Me.lblEstWeightTotal.Text = "lblEstWeightTotal"
         Me.lblEstWeightTotal.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
@@ -855,7 +855,7 @@ Partial Class RiceOrderConfirmation
         Me.XrTableCell16.Name = "XrTableCell16"
         Me.XrTableCell16.StylePriority.UseFont = False
         Me.XrTableCell16.StylePriority.UseTextAlignment = False
-        XrSummary3.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary3.Running = DevExpress.XtraReports.UI.SummaryRunning.Group
         Me.XrTableCell16.Summary = XrSummary3
         Me.XrTableCell16.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
         Me.XrTableCell16.TextFormatString = "{0:N0}"
@@ -875,7 +875,7 @@ Partial Class RiceOrderConfirmation
         Me.XrTableCell20.Multiline = True
         Me.XrTableCell20.Name = "XrTableCell20"
         Me.XrTableCell20.StylePriority.UseTextAlignment = False
-        XrSummary8.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary8.Running = DevExpress.XtraReports.UI.SummaryRunning.Group
         Me.XrTableCell20.Summary = XrSummary8
         Me.XrTableCell20.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
         Me.XrTableCell20.TextFormatString = "{0:N2}"

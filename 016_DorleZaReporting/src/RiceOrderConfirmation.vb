@@ -55,6 +55,8 @@ Public Class RiceOrderConfirmation
     Private Sub GroupFooter2_BeforePrint(sender As Object, e As System.Drawing.Printing.PrintEventArgs) Handles GroupFooter2.BeforePrint
         If String.IsNullOrWhiteSpace(Me.GetCurrentColumnValue("DeliveryNote")) Then
             Me.GroupFooter2.Visible = False
+        Else
+            Me.GroupFooter2.Visible = True
         End If
     End Sub
 
@@ -79,8 +81,10 @@ Public Class RiceOrderConfirmation
 
         ' The delivery appointment row is hidden when the required date is null or the empty-date
         ' constant.
-        If (Me.GetCurrentColumnValue("RequiredDate") = Nothing) OrElse (CType(Me.GetCurrentColumnValue("RequiredDate"), Date) = Torvovia.Interfaces.Constants.EmptyDateValue) Then
+        If IsDBNull(Me.GetCurrentColumnValue("RequiredDate")) OrElse (Me.GetCurrentColumnValue("RequiredDate") = Nothing) OrElse (CType(Me.GetCurrentColumnValue("RequiredDate"), Date) = Torvovia.Interfaces.Constants.EmptyDateValue) Then
             Me.XrTableRow3.Visible = False
+        Else
+            Me.XrTableRow3.Visible = True
         End If
 
     End Sub

@@ -1403,7 +1403,7 @@ Partial Class RicePassingNotice
         Me.XrTableCell23.Name = "XrTableCell23"
         Me.XrTableCell23.StylePriority.UseFont = False
         Me.XrTableCell23.StylePriority.UseTextAlignment = False
-        XrSummary4.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary4.Running = DevExpress.XtraReports.UI.SummaryRunning.Group
         Me.XrTableCell23.Summary = XrSummary4
         Me.XrTableCell23.Text = "XrTableCell23"
         Me.XrTableCell23.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
@@ -1420,7 +1420,7 @@ Partial Class RicePassingNotice
         Me.lblTotalQty.StylePriority.UseBorders = False
         Me.lblTotalQty.StylePriority.UseFont = False
         Me.lblTotalQty.StylePriority.UseTextAlignment = False
-        XrSummary5.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary5.Running = DevExpress.XtraReports.UI.SummaryRunning.Group
         Me.lblTotalQty.Summary = XrSummary5
         Me.lblTotalQty.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
         Me.lblTotalQty.TextFormatString = "{0:n0}"
@@ -1444,7 +1444,7 @@ Partial Class RicePassingNotice
         Me.lblSumAmount.StylePriority.UseBorders = False
         Me.lblSumAmount.StylePriority.UseFont = False
         Me.lblSumAmount.StylePriority.UseTextAlignment = False
-        XrSummary6.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary6.Running = DevExpress.XtraReports.UI.SummaryRunning.Group
         Me.lblSumAmount.Summary = XrSummary6
         Me.lblSumAmount.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
         Me.lblSumAmount.TextFormatString = "{0:C2}"

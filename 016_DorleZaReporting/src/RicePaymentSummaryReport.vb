@@ -122,7 +122,7 @@ Partial Public Class RicePaymentSummaryReport
             If String.IsNullOrWhiteSpace(.OrganisationEmail) Then
                 e.Cancel = True
             Else
-                lblOrgEmail.Text = String.Format("{0}", .AlternativeOrganisationEmail)
+                lblOrgEmail.Text = String.Format("{0}", .OrganisationEmail)
             End If
 
         End With
@@ -156,7 +156,7 @@ Partial Public Class RicePaymentSummaryReport
             xrLineSupplierHeaderBottom.Visible = False
         Else
             _currentPageNumberBySupplierId = 1
-            xrLineSupplierHeaderBottom.Visible = False
+            xrLineSupplierHeaderBottom.Visible = True
         End If
 
         lblPageNumber.Text = String.Format("Page {0}", _currentPageNumberBySupplierId)

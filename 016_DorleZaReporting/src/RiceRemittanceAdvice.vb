@@ -157,10 +157,14 @@ Partial Public Class RiceRemittanceAdvice
     End Sub
 
     ''' <summary>
-    ''' This state lives on the report instance and is not reset anywhere in this class.
+    ''' This state lives on the report instance and is reset each time the document is built.
     ''' </summary>
     Dim _currentSupplierId As Integer = 0
     Dim _currentPageNumberBySupplierId As Integer = 1
+    Private Sub RiceRemittanceAdvice_BeforePrint(sender As Object, e As PrintEventArgs) Handles MyBase.BeforePrint
+        _currentSupplierId = 0
+        _currentPageNumberBySupplierId = 1
+    End Sub
     Private Sub lblPageNumber_BeforePrint(sender As Object, e As PrintEventArgs) Handles lblPageNumber.BeforePrint
         ' Page numbers restart for each supplier. The count goes up while SupplierId matches the
         ' one seen on the last print and goes back to 1 when it changes, so suppliers 7, 7, 9
@@ -179,33 +183,33 @@ Partial Public Class RiceRemittanceAdvice
     End Sub
 
     ''' <summary>
-    ''' Reads the first data row rather than the current one. Any exception, such as one from an
+    ''' Reads the current data row. Any exception, such as one from an
     ''' empty or missing data source, is swallowed and leaves the cell's designed text in place.
     ''' </summary>
     Private Sub cellGrowerCode_BeforePrint(sender As Object, e As PrintEventArgs) Handles cellGrowerCode.BeforePrint
         Try
-            cellGrowerCode.Text = FirstRow.NzStr("SupplierCode")
+            cellGrowerCode.Text = CType(Me.GetCurrentRow(), DataRowView).Row.NzStr("SupplierCode")
         Catch
         End Try
     End Sub
 
     ''' <summary>
-    ''' Uses the same first-row read and swallowed exceptions as the grower code cell.
+    ''' Uses the same current-row read and swallowed exceptions as the grower code cell.
     ''' </summary>
     Private Sub cellGrowerDescription_BeforePrint(sender As Object, e As PrintEventArgs) Handles cellGrowerDescription.BeforePrint
         Try
-            cellGrowerDescription.Text = FirstRow.NzStr("SupplierDescription")
+            cellGrowerDescription.Text = CType(Me.GetCurrentRow(), DataRowView).Row.NzStr("SupplierDescription")
         Catch
         End Try
 
     End Sub
 
     ''' <summary>
-    ''' Uses the same first-row read and swallowed exceptions as the grower code cell.
+    ''' Uses the same current-row read and swallowed exceptions as the grower code cell.
     ''' </summary>
     Private Sub cellSeasonCode_BeforePrint(sender As Object, e As PrintEventArgs) Handles cellSeasonCode.BeforePrint
         Try
-            cellSeasonCode.Text = FirstRow.NzStr("SeasonCode")
+            cellSeasonCode.Text = CType(Me.GetCurrentRow(), DataRowView).Row.NzStr("SeasonCode")
         Catch
         End Try
     End Sub

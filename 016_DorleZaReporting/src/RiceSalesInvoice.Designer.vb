@@ -376,7 +376,7 @@ Partial Class RiceSalesInvoice
         'XrTableCell36
         '
         Me.XrTableCell36.CanGrow = False
-        Me.XrTableCell36.ExpressionBindings.AddRange(New DevExpress.XtraReports.UI.ExpressionBinding() {New DevExpress.XtraReports.UI.ExpressionBinding("BeforePrint", "Text", "[vw_RiceSalesInvoice].[DespatchDate]")})
+        Me.XrTableCell36.ExpressionBindings.AddRange(New DevExpress.XtraReports.UI.ExpressionBinding() {New DevExpress.XtraReports.UI.ExpressionBinding("BeforePrint", "Text", "[vw_RiceSalesInvoice].[SalesInvoiceDate]")})
         Me.XrTableCell36.Multiline = True
         Me.XrTableCell36.Name = "XrTableCell36"
         Me.XrTableCell36.TextFormatString = "{0:MM/dd/yyyy}"

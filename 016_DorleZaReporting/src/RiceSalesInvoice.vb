@@ -79,6 +79,7 @@ Public Class RiceSalesInvoice
         Dim sundryCost As New DespatchSundryCost(_sysArgs)
         _subReportDt = sundryCost.FetchList(filterArgs)
 
+        GroupFooter2.Visible = True
         ' With no row flagged as charge or credit, the footer is hidden and no subreport is built.
         If _subReportDt.AsEnumerable().Where(Function(w) w("Charge To Customer")).Count = 0 AndAlso
                 _subReportDt.AsEnumerable().Where(Function(w) w("Credit To Customer")).Count = 0 Then
@@ -142,7 +143,7 @@ Public Class RiceSalesInvoice
 
         ' Rows with a nonzero IsPallet are left out of the quantity total.
         lblTotalQuantity.Text = table.AsEnumerable.Where(Function(y) y.NzInt("IsPallet") = 0).
-                Sum(Function(x) If(x.NzInt("OrderUnitTypeID") = 1, x.NzInt("Weight"), x.NzInt("Quantity"))).ToString("n0")
+                Sum(Function(x) If(x.NzInt("OrderUnitTypeID") = 1, x.NzDec("Weight"), x.NzDec("Quantity"))).ToString("n0")
 
     End Sub
 
@@ -151,6 +152,8 @@ Public Class RiceSalesInvoice
                                          Handles GroupFooter1.BeforePrint
         If String.IsNullOrWhiteSpace(GetCurrentColumnValue("CarrierConfirmationComments")) Then
             GroupFooter1.Visible = False
+        Else
+            GroupFooter1.Visible = True
         End If
     End Sub
 

@@ -86,10 +86,10 @@ Partial Public Class RunPackoutReportANT
         End If
 
         Dim packoutReportRows = (From row In _ytdData.AsEnumerable
-                               Where row.NzStr("PackrunId") = _packrunIds.First)
+                               Where _packrunIds.Any(Function(id) row.NzStr("PackrunId") = id))
 
 
-        ' The report cannot be built without a summary row for the first run, so this throws
+        ' The report cannot be built without a summary row for the selected runs, so this throws
         ' instead of showing an empty report.
         If packoutReportRows.Count > 0 Then
             _packoutReportDt = packoutReportRows.CopyToDataTable
@@ -146,8 +146,8 @@ Partial Public Class RunPackoutReportANT
                 Catch ex As Exception
                     units = 0
                 End Try
-                ' The Units and Crates columns are added only when the query succeeds. If it
-                ' fails, neither column exists.
+                ' The Units and Crates columns are added only when the query returns a row. A
+                ' failed query is raised to the caller, so no report is built without them.
                 Dim colData As New DataColumn("Units", GetType(Integer))
                 colData.DefaultValue = units
                 _packoutReportDt.Columns.Add(colData)
@@ -164,7 +164,7 @@ Partial Public Class RunPackoutReportANT
 
             End If
         Catch ex As Exception
-
+            Throw
         End Try
 
 

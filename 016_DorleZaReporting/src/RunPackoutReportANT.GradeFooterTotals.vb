@@ -66,7 +66,7 @@ Partial Public Class RunPackoutReportANT
                             tableCell.Borders = BorderSide.None
                             If tableCell Is tableRow.cells(0) Then
                                 tableCell.Borders = tableCell.Borders Or BorderSide.Left
-                            ElseIf (tableCell Is tableDetail.Rows.LastRow.Cells(tableRow.cells.Count - 1)) Then
+                            ElseIf (tableCell Is tableRow.cells(tableRow.cells.Count - 1)) Then
                                 tableCell.Borders = tableCell.Borders Or BorderSide.Right
                             End If
                         Next

@@ -66,7 +66,7 @@ Partial Public Class RunPackoutReportANT
                     ' 10 trays.
                     tces += gw / pw
                 Else
-                    tces += rows.Sum(Function(x) x.NzDec("ProductTCEs"))
+                    tces += filByWeightGroup.Sum(Function(x) x.NzDec("ProductTCEs"))
 
                 End If
                 totalKgs += gw

@@ -122,10 +122,14 @@ Public Class RunPackoutReportANTCombined
         End Select
 
         ' gets the latest packrun date for the YTD
-        _ytdStartDate = (From x As DataRow In DirectCast(DataSource, DataTable) Select RadExtensions.EndOfDay(CDate(x("StartDateTime")))).Max()
+        If DirectCast(DataSource, DataTable).Rows.Count > 0 Then
+            _ytdStartDate = (From x As DataRow In DirectCast(DataSource, DataTable) Select RadExtensions.EndOfDay(CDate(x("StartDateTime")))).Max()
+        End If
 
         ' Set the packoutreport Datatable
-        _packoutReportDt = (From x As DataRow In New DorleZa.BusinessObjects.vw_RunPackoutSummaryReport(_sysArgs, Nothing).ListAsDataTable(filterArguments) Order By x("Tag")).CopyToDataTable()
+        Dim summaryDt As DataTable = New DorleZa.BusinessObjects.vw_RunPackoutSummaryReport(_sysArgs, Nothing).ListAsDataTable(filterArguments)
+        Dim orderedRows = From x As DataRow In summaryDt Order By x("Tag")
+        _packoutReportDt = If(orderedRows.Any(), orderedRows.CopyToDataTable(), summaryDt.Clone())
 
         _batchCodes = (From row As DataRow In _packoutReportDt Select RadExtensions.NzStr(row, "BatchCode")).Distinct().ToList()
 
@@ -137,8 +141,8 @@ Public Class RunPackoutReportANTCombined
             If _packoutReportDt.Rows.Count > 0 Then
                 Dim itms = From row In _packoutReportDt Group By pr = row("PackrunId") Into data = Group
                 ' TotalPackedWeight repeats on every row of a packrun, so it is taken once per
-                ' packrun. CInt rounds each value to a whole number before the sum.
-                tippedWeight = (From g In itms Select CInt(g.Data.First()("TotalPackedWeight"))).Sum()
+                ' packrun. Each value is summed as a decimal.
+                tippedWeight = (From g In itms Select CDec(g.Data.First()("TotalPackedWeight"))).Sum()
             End If
 
         End If

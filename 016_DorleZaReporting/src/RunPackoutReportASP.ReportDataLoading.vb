@@ -109,8 +109,8 @@ Partial Public Class RunPackoutReportASP
         'retrieve Units from vw_RunPackoutTipped for the selected packrun
         Dim sql = "SELECT SUM([Bins]) AS Units,SUM([TippedWeight]) AS TippedWeight, SUM([Crates]) AS Crates FROM [vw_RunPackoutTipped] Where PackrunId = @PackrunId"
         With ((CType(_sysArgs, SystemArguments)).Db)
-            ' Any failure here is swallowed. In that case the Units and Crates columns are never
-            ' added to the table.
+            ' Any failure here is raised to the caller, so the report is not built without the
+            ' Units and Crates columns.
             Try
                 Dim cmd = .GetSqlStringCommand(sql)
                 .AddInParameter(cmd, "PackrunId", DbType.Int32, _packrunIds.First)
@@ -144,7 +144,7 @@ Partial Public Class RunPackoutReportASP
                 End If
 
             Catch ex As Exception
-
+                Throw
             End Try
         End With
 

@@ -71,7 +71,7 @@ Partial Public Class RunPackoutReportASP
                         cell.Borders = BorderSide.None
                         If cell Is row.cells(0) Then
                             cell.Borders = cell.Borders Or BorderSide.Left
-                        ElseIf cell Is Me.tableDetail.Rows.LastRow.Cells( _
+                        ElseIf cell Is row.cells( _
                             row.cells.Count - 1) Then
                             cell.Borders = cell.Borders Or BorderSide.Right
                         End If
@@ -188,13 +188,13 @@ Partial Public Class RunPackoutReportASP
                 Dim mmCountLabel As String = dr.NzStr("MMCount")
                 Dim mmCountMin As Integer = dr.NzInt("MMCountMin")
                 Dim mmCountMax As Integer = dr.NzInt("MMCountMax")
-                Dim average As Integer
+                Dim average As Decimal
                 ' A zero maximum means the size has a single value, so the minimum is used alone.
                 If mmCountMax = 0 Then
                     average = mmCountMin
                 Else
-                    ' Integer assignment rounds half to even. For example, (61 + 64) / 2 = 62.5 is
-                    ' stored as 62.
+                    ' The midpoint keeps its fraction. For example, (61 + 64) / 2 = 62.5 is
+                    ' stored as 62.5.
                     average = (mmCountMin + mmCountMax) / 2
                 End If
                 Dim percentOfGrade As Decimal = 0

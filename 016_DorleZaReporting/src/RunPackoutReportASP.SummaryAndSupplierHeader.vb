@@ -66,7 +66,7 @@ Partial Public Class RunPackoutReportASP
                     ' DivideByZeroException.
                     totalTces += (fillTypeWeight / weight)
                 Else
-                    totalTces += filter.Sum(Function(x) x.NzDec("ProductTCEs"))
+                    totalTces += grp.Sum(Function(x) x.NzDec("ProductTCEs"))
                 End If
                 totalKgs += fillTypeWeight
             Next

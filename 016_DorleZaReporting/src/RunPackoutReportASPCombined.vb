@@ -346,10 +346,14 @@ Public Class RunPackoutReportASPCombined
             ' different sources. Each group also adds into the report-wide marketable totals.
             For Each fillGroup In dtBySizeAndPackType.GroupBy(Function(x As DataRow) x("FillByWeight"))
                 If CBool(fillGroup(0).Item("FillByWeight")) Then
-                    ' Per-tray weight is looked up for the packrun of the current row.
-                    _rejectTrays = Reporting.ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, CType(GetCurrentColumnValue("PackrunId"), Integer))
+                    ' Per-tray weight is looked up for each packrun in the group, and that
+                    ' packrun's kilograms are divided by it.
                     Dim totalKgs As Decimal = (From row As DataRow In fillGroup Select row.NzDec("PackedWeight")).Sum
-                    Dim tces As Decimal = totalKgs / _rejectTrays
+                    Dim tces As Decimal = 0
+                    For Each packrunGroup In fillGroup.GroupBy(Function(row As DataRow) row.NzInt("PackrunId"))
+                        _rejectTrays = Reporting.ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, packrunGroup.Key)
+                        tces += (From row As DataRow In packrunGroup Select row.NzDec("PackedWeight")).Sum / _rejectTrays
+                    Next
                     marketableTces += tces
                     marketableKgs += totalKgs
                     _totalMarketableTces += tces
@@ -415,7 +419,7 @@ Public Class RunPackoutReportASPCombined
                     rejectTrays = Reporting.ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, CType(GetCurrentColumnValue("PackrunId"), Integer))
                     totalTces += totalKgRejects / rejectTrays
                 Else
-                    totalTces += (From row As DataRow In dtByMarketable Select row.NzDec("ProductTCEs")).Sum
+                    totalTces += (From row As DataRow In rejectGroup Select row.NzDec("ProductTCEs")).Sum
                 End If
                 totalKgs += totalKgRejects
             Next

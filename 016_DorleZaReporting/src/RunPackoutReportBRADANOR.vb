@@ -20,6 +20,8 @@ Partial Public Class RunPackoutReportBRADANOR
     Private _packoutReportDt As DataTable = New DataTable
     Private _tippedReportDt As DataTable = New DataTable
     Private _rejectAnalysisReport As DataTable = New DataTable
+    Private _detailBorders As BorderSide
+    Private _detailCellBorders As New List(Of BorderSide)
 
 
     Public Sub New(sysArgs As ISystemArguments, packrunIds As List(Of Integer), reportTitle As String, Optional rejectAnalysisReport As DataTable = Nothing, Optional originalPackrunCode As String = "")
@@ -32,6 +34,10 @@ Partial Public Class RunPackoutReportBRADANOR
         _packrunIds = packrunIds
         lblTitle.Text = reportTitle
         _rejectAnalysisReport = rejectAnalysisReport
+        _detailBorders = tableDetail.Borders
+        For Each cell As XRTableCell In tableDetail.Rows.LastRow.Cells
+            _detailCellBorders.Add(cell.Borders)
+        Next
 
         SetOrganiationDetails()
         LoadReportData(originalPackrunCode)
@@ -147,6 +153,7 @@ Partial Public Class RunPackoutReportBRADANOR
             End If
         Catch ex As Exception
             'Handle data error
+            Throw
         End Try
 
         Dim dv As DataView = _packoutReportDt.DefaultView
@@ -206,6 +213,12 @@ Partial Public Class RunPackoutReportBRADANOR
                 ElseIf cell Is tableDetail.Rows.LastRow.Cells(cells.Count - 1) Then
                     cell.Borders = cell.Borders Or BorderSide.Right
                 End If
+            Next
+        Else
+            Me.tableDetail.Borders = _detailBorders
+            Dim cells As XRTableCellCollection = tableDetail.Rows.LastRow.Cells
+            For i As Integer = 0 To Math.Min(cells.Count, _detailCellBorders.Count) - 1
+                cells(i).Borders = _detailCellBorders(i)
             Next
         End If
 

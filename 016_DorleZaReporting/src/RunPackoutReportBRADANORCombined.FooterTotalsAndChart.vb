@@ -77,7 +77,7 @@ Partial Public Class RunPackoutReportBRADANORCombined
         ' CopyToDataTable throws on an empty sequence, which is why the count is checked first.
         Dim dtGrade As DataTable = gradeRows.CopyToDataTable
         Dim gradeWeight As Decimal = dtGrade.AsEnumerable.Sum(Function(row) row.NzDec("PackedWeight"))
-        If gradeWeight <> 0 Then
+        If gradeWeight <> 0 AndAlso primaryWeight <> 0 Then
             percentOfTotal = gradeWeight / primaryWeight
         End If
         ' The grade total is always its whole grade, so this is fixed at 100%.
@@ -107,7 +107,7 @@ Partial Public Class RunPackoutReportBRADANORCombined
                 Dim average As Decimal
                 ' Each row's share of the grade's packed weight is its weighting, and the shares
                 ' sum to 1. A row with 30 of 100 kg at count 22 adds 6.6 to the average.
-                average = dr.NzDec("PackedWeight") / gradeWeight
+                average = If(gradeWeight = 0, 0D, dr.NzDec("PackedWeight") / gradeWeight)
                 averageWeigth = averageWeigth + averageMmCount * average
             Next
             lblAverageSizeOfGrade.Text = String.Format("{0:0.00}", averageWeigth)

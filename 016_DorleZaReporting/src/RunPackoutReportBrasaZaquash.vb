@@ -145,7 +145,7 @@ Public Class RunPackoutReportBrasaZaquash
         End If
     End Sub
     Private Sub ReportFooter_BeforePrint(sender As Object, e As System.Drawing.Printing.PrintEventArgs) Handles ReportFooter.BeforePrint
-        Dim ReportNotes As String = CStr(Me.GetCurrentColumnValue("PackoutReportComments"))
+        Dim ReportNotes As String = Convert.ToString(Me.GetCurrentColumnValue("PackoutReportComments"))
         Me.lblPackoutReportComments.Text = ReportNotes
 
     End Sub

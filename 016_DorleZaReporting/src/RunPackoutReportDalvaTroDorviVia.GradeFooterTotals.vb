@@ -64,7 +64,7 @@ Partial Public Class RunPackoutReportDalvaTroDorviVia
                             c.Borders = DevExpress.XtraPrinting.BorderSide.None
                             If c Is r.cells(0) Then
                                 c.Borders = c.Borders Or DevExpress.XtraPrinting.BorderSide.Left
-                            ElseIf c Is Me.tableDetail.Rows.LastRow.Cells(r.cells.Count - 1) Then
+                            ElseIf c Is r.cells(r.cells.Count - 1) Then
                                 c.Borders = c.Borders Or DevExpress.XtraPrinting.BorderSide.Right
                             End If
                         Next

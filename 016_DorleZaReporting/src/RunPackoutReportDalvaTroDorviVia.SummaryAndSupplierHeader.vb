@@ -92,7 +92,7 @@ Partial Public Class RunPackoutReportDalvaTroDorviVia
                     charWeight = ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, CInt(GetCurrentColumnValue("PackrunId")))
                     totalTces += packedKgs / charWeight
                 Else
-                    totalTces += checkBasis.Sum(Function(x) x.NzDec("ProductTCEs"))
+                    totalTces += g.Sum(Function(x) x.NzDec("ProductTCEs"))
                 End If
                 totalKgs += packedKgs
             Next

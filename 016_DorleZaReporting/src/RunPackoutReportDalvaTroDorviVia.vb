@@ -183,6 +183,7 @@ Partial Public Class RunPackoutReportDalvaTroDorviVia
                     _packoutReportDt.Columns.Add(dc)
                 End If
             Catch ex As Exception
+                Throw
             End Try
         End With
 

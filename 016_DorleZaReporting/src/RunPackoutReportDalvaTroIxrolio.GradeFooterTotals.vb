@@ -36,9 +36,8 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
         If ds.Rows.Count = 0 Then Exit Sub
 
         Dim dv = ds.AsEnumerable().Where(Function(dr) dr.NzStr("ProductSizeCode") = productSize And dr.NzStr("GradeCode") = gradeCode)
-        ' The grade share divides by packed weight summed across the whole table, not only this
-        ' grade or size.
-        Dim marketableTotals = ds.AsEnumerable().Where(Function(dr) dr.NzInt("Marketable") = True).Sum(Function(dr) dr.NzDec("PackedWeight"))
+        ' The grade share divides by packed weight summed across every size of this grade.
+        Dim marketableTotals = ds.AsEnumerable().Where(Function(dr) dr.NzStr("GradeCode") = gradeCode).Sum(Function(dr) dr.NzDec("PackedWeight"))
         Dim grandTotalWtInGroup As Decimal = 0
 
         If dv.Count = 0 Then Exit Sub
@@ -264,7 +263,7 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
 
     Private Sub ReportFooter_BeforePrint(ByVal sender As Object, ByVal e As PrintEventArgs) Handles ReportFooter.BeforePrint
         'Footer Comments
-        Dim comments = CStr(GetCurrentColumnValue("PackoutReportComments"))
+        Dim comments = Convert.ToString(GetCurrentColumnValue("PackoutReportComments"))
 
         'Display
         lblPackoutReportComments.Text = comments

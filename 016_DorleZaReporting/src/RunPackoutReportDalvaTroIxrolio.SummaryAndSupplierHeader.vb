@@ -74,7 +74,7 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
                 Else
                     ' Rows that are not filled by weight add their ProductTCEs to the reject
                     ' tray total.
-                    productTces += marketableData.Sum(Function(x) DirectCast(x, DataRow).NzDec("ProductTCEs"))
+                    productTces += grp.Sum(Function(x) DirectCast(x, DataRow).NzDec("ProductTCEs"))
                 End If
 
                 productKgs += productWeight
@@ -179,6 +179,8 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
     Private Sub XrTableCell2_BeforePrint(ByVal sender As Object, ByVal e As PrintEventArgs) Handles XrTableCell2.BeforePrint
         If (CBool(GetCurrentColumnValue("IsWaste"))) Then
             XrTableCell2.ForeColor = Color.White
+        Else
+            XrTableCell2.ForeColor = Color.Empty
         End If
     End Sub
 

@@ -91,7 +91,7 @@ Partial Public Class RunPackoutReportDalvaTroStandard
         lblPercentOfGrade.Text = (String.Format("{0:0.00%}", gradePercent))
 
         'MMCos
-        Dim rateCardItemQuery = From dr In table Where dr.Field(Of String)("UnitOfMeasure") = "MMCos"
+        Dim rateCardItemQuery = From dr In rowsWithGradeSizeMarketable Where dr.Field(Of String)("UnitOfMeasure") = "MMCos"
 
         Dim tcesTotal As Decimal = 0
         Dim kgsTotal As Decimal = 0

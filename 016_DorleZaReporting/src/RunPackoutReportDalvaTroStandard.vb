@@ -174,7 +174,7 @@ Partial Public Class RunPackoutReportDalvaTroStandard
 
 
         Catch ex As Exception
-
+            Throw
         End Try
 
         Dim dv = _packoutReportDt.DefaultView

@@ -147,8 +147,8 @@ Public Class RunPackoutReportDalvaTroStandardCombined
         Else
             If Me._packoutReportDt.Rows.Count > 0 Then
                 ' Takes TotalPackedWeight from the first row of each packrun so each run counts
-                ' once. CInt rounds to whole kg, e.g. runs of 1200.6 and 800 give 2001.
-                tipped = Me._packoutReportDt.AsEnumerable().GroupBy(Function(x) x("PackrunId")).Sum(Function(g) CInt(g.First()("TotalPackedWeight")))
+                ' once. CDec keeps fractional kg, e.g. runs of 1200.6 and 800 give 2000.6.
+                tipped = Me._packoutReportDt.AsEnumerable().GroupBy(Function(x) x("PackrunId")).Sum(Function(g) CDec(g.First()("TotalPackedWeight")))
             End If
         End If
 
@@ -289,7 +289,7 @@ Public Class RunPackoutReportDalvaTroStandardCombined
                 For Each item In rows.GroupBy(Function(r) r("PackrunId"))
                     ' The last kg-per-tray value fetched stays in _rejectTrays and is shown in the
                     ' report footer comment.
-                    _rejectTrays = ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, GetCurrentColumnValue("PackrunId"))
+                    _rejectTrays = ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, item.Key)
                     For Each dr In item
                         If CBool(dr("FillByWeight")) = True Then
                             ' Reject
@@ -367,7 +367,7 @@ Public Class RunPackoutReportDalvaTroStandardCombined
                     dt.Columns.Add(New DataColumn("Average", GetType(Decimal)))
 
                     Dim averageRRCount As Decimal = 0
-                    Dim sizeCount As Integer = 0
+                    Dim sizeCount As Decimal = 0
                     Dim ppp As Decimal = 0
                     For Each row As DataRow In dt.Rows
                         Dim mmCount = row.NzStr("MMCount")
@@ -378,8 +378,7 @@ Public Class RunPackoutReportDalvaTroStandardCombined
                         If countMax = 0 Then
                             sizeCount = countMin
                         Else
-                            ' Midpoint of the size range, assigned to an Integer. VB rounds half
-                            ' to even, so 70 and 75 give 72.5, which becomes 72.
+                            ' Midpoint of the size range, e.g. 70 and 75 give 72.5.
                             sizeCount = ((countMin + countMax) / 2)
                         End If
                         ppp = 0

@@ -122,7 +122,7 @@ Public Class RunPackoutReportDalvaTroVelralin
             db.AddInParameter(cmd, "PackrunId", DbType.Int32, _packrunIds.First)
             Dim tippedDt = Torvovia.Core.Data.ExecuteDataTable(_sysArgs, Nothing, cmd)
             ' Units and Crates are added only when the query returns a row. If the query fails,
-            ' the outer Catch leaves both columns out.
+            ' the outer Catch passes the error on to the caller.
             If tippedDt.Rows.Count > 0 Then
                 Try
                     ' SUM over no matching rows returns NULL. Converting that to Integer throws,
@@ -145,7 +145,7 @@ Public Class RunPackoutReportDalvaTroVelralin
                 _packoutReportDt.Columns.Add(column)
             End If
         Catch ex As Exception
-
+            Throw
         End Try
 
         Dim view = _packoutReportDt.DefaultView

@@ -112,8 +112,8 @@ Partial Public Class RunPackoutReportEVRETO
                 .AddInParameter(oSqlCommand, "PackrunId", DbType.Int32, _packrunIds.First)
                 BinsTippedDt = Data.ExecuteDataTable(_sysArgs, Nothing, oSqlCommand)
                 ' An aggregate query without GROUP BY returns one row, so Units and Crates are
-                ' added whenever the query succeeds. If it throws, the outer catch leaves both
-                ' columns off the table.
+                ' added whenever the query succeeds. If it throws, the outer catch passes the
+                ' error on to the caller.
                 If BinsTippedDt.Rows.Count > 0 Then
 
                     Try
@@ -140,7 +140,7 @@ Partial Public Class RunPackoutReportEVRETO
                     Me._packoutReportDt.Columns.Add(cratesColumn)
                 End If
             Catch ex As Exception
-
+                Throw
             End Try
 
             Dim dvView = Me._packoutReportDt.DefaultView

@@ -39,9 +39,9 @@ Partial Public Class RunPackoutReportEVRETO
 		End If
 
 		'' Get the total for the overall product and size.
-		Dim rowsOverall = dsSnapshot.AsEnumerable().Where(Function(row) row("ProductSizeCode").ToString().Equals(sizeCode) AndAlso row("HandlingUnitCode").ToString().Equals(hU))
+		Dim rowsOverall = dsSnapshot.AsEnumerable().Where(Function(row) row("GradeCode").ToString().Equals(gradeCode) AndAlso row("ProductSizeCode").ToString().Equals(sizeCode) AndAlso row("HandlingUnitCode").ToString().Equals(hU))
 
-		Dim totalsRows = dsSnapshot.AsEnumerable().Where(Function(row) row("ProductSizeCode").ToString().Equals(sizeCode))
+		Dim totalsRows = dsSnapshot.AsEnumerable().Where(Function(row) row("GradeCode").ToString().Equals(gradeCode))
 
 		Dim totalOverallTotal As Decimal = totalsRows.Sum(Function(dr) RadExtensions.NzDec(dr, "PackedWeight"))
 
@@ -72,6 +72,7 @@ Partial Public Class RunPackoutReportEVRETO
 				End If
 			Next
 		Else
+			tableDetail.Borders = DevExpress.XtraPrinting.BorderSide.Left Or DevExpress.XtraPrinting.BorderSide.Right
 			For Each row As Object In tableDetail.Rows
 				For Each cell As DevExpress.XtraReports.UI.XRTableCell In row.cells
 					cell.Borders = DevExpress.XtraPrinting.BorderSide.None
@@ -79,7 +80,7 @@ Partial Public Class RunPackoutReportEVRETO
 					If (cell Is row.cells(0)) Then
 						'' First cell in the row.
 						cell.Borders = cell.Borders Or DevExpress.XtraPrinting.BorderSide.Left
-					ElseIf (cell Is Me.tableDetail.Rows.LastRow.Cells(row.cells.Count - 1)) Then
+					ElseIf (cell Is row.cells(row.cells.Count - 1)) Then
 						'' Last cell in the row.
 						cell.Borders = cell.Borders Or DevExpress.XtraPrinting.BorderSide.Right
 					End If
@@ -99,8 +100,8 @@ Partial Public Class RunPackoutReportEVRETO
 				totalTemp = 0
 			End If
 			If totalOverallTotal <> 0 Then
-				' Divisor is the packed weight for this size across all grades and units in
-				' the table.
+				' Divisor is the packed weight of this grade across all its sizes and units
+				' in the table.
 				gradeTotalTemp = totalDiscard / totalOverallTotal
 			Else
 				gradeTotalTemp = 0
@@ -109,7 +110,7 @@ Partial Public Class RunPackoutReportEVRETO
 		lblPercentOfTotal.Text = String.Format("{0:0.00%}", totalTemp)
 		lblPercentOfGrade.Text = String.Format("{0:0.00%}", gradeTotalTemp)
 
-		Dim rowsTces = dsSnapshot.AsEnumerable().Where(Function(row) row("ProductSizeCode").ToString().Equals(sizeCode) AndAlso row("HandlingUnitCode").ToString().Equals(hU))
+		Dim rowsTces = dsSnapshot.AsEnumerable().Where(Function(row) row("GradeCode").ToString().Equals(gradeCode) AndAlso row("ProductSizeCode").ToString().Equals(sizeCode) AndAlso row("HandlingUnitCode").ToString().Equals(hU))
 
 		Dim total As Decimal = 0
 		Dim totalWeight As Decimal = 0
@@ -136,8 +137,7 @@ Partial Public Class RunPackoutReportEVRETO
 		Next
 		lblTCEsdetail.Text = total
 		lblKgsDetail.Text = totalWeight
-		' Quantity counts every grade with this size and handling unit, not only the current
-		' grade.
+		' Quantity counts only the current grade with this size and handling unit.
 		XrTableCell7.Text = rowsOverall.Sum(Function(y) RadExtensions.NzInt(y, "PackedQuantity"))
 	End Sub
 

@@ -87,7 +87,7 @@ Partial Public Class RunPackoutReportEVRETO
                     tces += weightSum / boxesPerTray
                 Else
                     'add tces from tce field in table
-                    tces += Aggregate row In markenterResults
+                    tces += Aggregate row In grade
                             Into Sum(row.NzDec("ProductTCEs"))
                 End If
                 'add weight to total

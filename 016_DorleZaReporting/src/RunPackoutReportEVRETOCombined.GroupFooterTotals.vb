@@ -56,7 +56,7 @@ Partial Public Class RunPackoutReportEVRETOCombined
 			Dim matchingGradeRows = From dr In dataTable Where dr("GradeCode") = gradeCode
 			Dim matchingRows = From dr In dataTable Where dr("GradeCode") = gradeCode And dr("MMCount") = productSizeCode
 
-			Dim totalGradedWeight = matchingRows.Sum(Function(dr) CType(dr("PackedWeight"), Decimal))
+			Dim totalGradedWeight = matchingGradeRows.Sum(Function(dr) dr.NzDec("PackedWeight"))
 
 			Dim minSize = CType((From dr In dataTable Where dr("GradeCode") = gradeCode Select dr("ProductSizeCode")).Min, String)
 			Dim maxSize = CType((From dr In dataTable Where dr("GradeCode") = gradeCode Select dr("ProductSizeCode")).Max, String)
@@ -64,9 +64,8 @@ Partial Public Class RunPackoutReportEVRETOCombined
 			If matchingGradeRows.Count = 0 Then
 				Exit Sub
 			Else
-				' CopyToDataTable throws on an empty sequence, so this only runs after the
-				' Count check above.
-				Dim dValue = (From row In matchingGradeRows.CopyToDataTable.AsEnumerable Select row.NzDec("PackedWeight")).Sum
+				' Packed weight of this grade and size only; an empty match sums to zero.
+				Dim dValue = (From row In matchingRows Select row.NzDec("PackedWeight")).Sum
 				' Non-marketable rows close the table box with a bottom border, plus a left
 				' border on the first cell and a right border on the last.
 				If marketable = False Then
@@ -212,7 +211,7 @@ Partial Public Class RunPackoutReportEVRETOCombined
 				' ((packed weight of each MM count grade/total weight of grade:
 				gradeTable.Columns.Add(New DataColumn("AverageMMCount", GetType(Decimal)))
 				gradeTable.Columns.Add(New DataColumn("Average", GetType(Decimal)))
-				Dim minMaxAverageSize As Integer
+				Dim minMaxAverageSize As Decimal
 				Dim mmCountMax As Integer
 				Dim mmCountMin As Integer
 				Dim mmCount As String
@@ -230,11 +229,11 @@ Partial Public Class RunPackoutReportEVRETOCombined
 					If mmCountMax = 0 Then
 						minMaxAverageSize = mmCountMin
 					Else
-						' minMaxAverageSize is an Integer, so a half midpoint rounds to even.
-						' For example, (60 + 65) / 2 gives 62.
+						' minMaxAverageSize is a Decimal, so a half midpoint is kept.
+						' For example, (60 + 65) / 2 gives 62.5.
 						minMaxAverageSize = (mmCountMin + mmCountMax) / 2
 					End If
-					weightPercent = row.NzDec("PackedWeight") / totalGradedWeight
+					weightPercent = If(totalGradedWeight = 0D, 0D, row.NzDec("PackedWeight") / totalGradedWeight)
 					averageSize = averageSize + (minMaxAverageSize * weightPercent)
 				Next
 				Me.lblAverageSizeOfGrade.Text = String.Format("{0:0.00}", averageSize)

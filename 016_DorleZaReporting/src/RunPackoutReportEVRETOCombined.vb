@@ -154,7 +154,7 @@ Partial Public Class RunPackoutReportEVRETOCombined
             If _packoutReportDt.Rows.Count > 0 Then
                 ' TotalPackedWeight is read from the first row of each packrun, so a packrun with
                 ' three rows of 500 adds 500, not 1500.
-                totalTippedWeight = _packoutReportDt.AsEnumerable.GroupBy(Function(x) x("PackrunId")).Sum(Function(g) CInt(g.First.Item("TotalPackedWeight")))
+                totalTippedWeight = _packoutReportDt.AsEnumerable.GroupBy(Function(x) x("PackrunId")).Sum(Function(g) CDec(g.First.Item("TotalPackedWeight")))
             End If
         End If
 

@@ -192,6 +192,7 @@ Public Class RunPackoutReportEVRETONewCombined
                 End If
             Next
         Else
+            tblDetail.Borders = tblDetail.Borders And Not BorderSide.Bottom
             For Each row In tblDetail.Rows
                 For Each cell As XRTableCell In row.cells
                     cell.Borders = BorderSide.None
@@ -226,7 +227,8 @@ Public Class RunPackoutReportEVRETONewCombined
         If CBool(GetCurrentColumnValue("FillByWeight")) Then
             _rejectTrays = ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, CInt(GetCurrentColumnValue("PackrunId")))
             Dim actualSumKgs = rows.Sum(Function(x) x.NzDec("PackedWeight"))
-            _rejectTces = actualSumKgs / _rejectTrays
+            _rejectTces = rows.GroupBy(Function(x) x.NzInt("PackrunId")).
+                Sum(Function(pg) pg.Sum(Function(x) x.NzDec("PackedWeight")) / ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, pg.Key))
 
             lblTCEsdetail.Text = Format(_rejectTces, "#,0.00")
             lblKgsDetail.Text = Format(actualSumKgs, "#,0.00")
@@ -310,7 +312,8 @@ Public Class RunPackoutReportEVRETONewCombined
             If CBool(ggr(0)("FillByWeight")) Then
                 _rejectTrays = ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, CInt(GetCurrentColumnValue("PackrunId")))
                 Dim sumOfGradeKgs = ggr.Sum(Function(x) x.NzDec("PackedWeight"))
-                Dim tces = sumOfGradeKgs / _rejectTrays
+                Dim tces = ggr.GroupBy(Function(x) x.NzInt("PackrunId")).
+                    Sum(Function(pg) pg.Sum(Function(x) x.NzDec("PackedWeight")) / ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, pg.Key))
 
                 totalTCEs += tces
                 totalKGs += sumOfGradeKgs
@@ -362,7 +365,6 @@ Public Class RunPackoutReportEVRETONewCombined
 
         Dim totalMarketableTces As Decimal = 0
         Dim totalMarketableKgs As Decimal = 0
-        Dim totalTrays As Decimal = 0
         If marketable Then
             totalMarketableKgs = _totalMarketableKgs
             totalMarketableTces = _totalMarketableTces
@@ -371,9 +373,9 @@ Public Class RunPackoutReportEVRETONewCombined
 
                 Dim sumOfGradeKgs = items.Sum(Function(x) x.NzDec("PackedWeight"))
                 If CBool(items(0)("FillByWeight")) Then
-                    ' The tray weight comes from the packrun of the current row.
-                    totalTrays = ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, CInt(GetCurrentColumnValue("PackrunId")))
-                    totalMarketableTces += sumOfGradeKgs / totalTrays
+                    ' Each packrun's kilograms are divided by that packrun's own tray weight.
+                    totalMarketableTces += items.GroupBy(Function(x) x.NzInt("PackrunId")).
+                        Sum(Function(pg) pg.Sum(Function(x) x.NzDec("PackedWeight")) / ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, pg.Key))
                 Else
                     totalMarketableTces += items.Sum(Function(row As DataRow) row.NzDec("ProductTCEs"))
                 End If

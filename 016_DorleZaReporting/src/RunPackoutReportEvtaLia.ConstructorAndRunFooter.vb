@@ -78,6 +78,7 @@ Partial Public Class RunPackoutReportEvtaLia
             If _rejectAnalysisReport Is Nothing Then
                 XrPageBreak1.Visible = False
                 XrSubRejectAnalysis.Visible = False
+                tableRowRepackLosses.Visible = False
             Else
                 Dim rejectAnalysis = New RejectAnalysisReport(_sysArgs)
                 rejectAnalysis.DataSource = _rejectAnalysisReport
@@ -87,9 +88,9 @@ Partial Public Class RunPackoutReportEvtaLia
                 tableRowRepackLosses.Visible = False
             End If
         Else
-            Dim manyPackruns = _packoutReportDt.AsEnumerable.Where(Function(row) _packrunIds.First = row("PackrunId"))
-            ' Distinct makes each distinct total count once however many rows repeat it.
-            Dim totalPackout = manyPackruns.Select(Function(row) row.NzDec("TotalPackedWeight")).Distinct.Sum()
+            Dim manyPackruns = _packoutReportDt.AsEnumerable.Where(Function(row) _packrunIds.Contains(CInt(row("PackrunId"))))
+            ' Each packrun's total is taken once, from its first row, however many rows repeat it.
+            Dim totalPackout = manyPackruns.GroupBy(Function(row) CInt(row("PackrunId"))).Sum(Function(g) g.First().NzDec("TotalPackedWeight"))
             Dim totalTippedWeight = CDec(_packoutReportDt.AsEnumerable.FirstOrDefault()("TippedWeight"))
             ' This goes negative when tipped weight exceeds packout. For example, 950 - 1,000
             ' gives -50.

@@ -40,11 +40,11 @@ Partial Public Class RunPackoutReportEvtaLia
         ' With an empty table nothing is assigned, and the cells keep the designer text.
         If dt.Rows.Count Then
             Dim newDT = From row In dt
-                        Where row("GradeCode") = currentGrade AndAlso row("ProductSizeCode") = currentSize AndAlso row("IsWaste") Is Nothing
+                        Where row("GradeCode") = currentGrade AndAlso row("ProductSizeCode") = currentSize AndAlso (IsDBNull(row("IsWaste")) OrElse Not CBool(row("IsWaste")))
 
-            Dim totalTotal As Integer = (From dr In dt Where dr("GradeCode") = currentGrade AndAlso dr("IsWaste") Is Nothing AndAlso dr("ProductSizeCode") <> "BIN").Sum(Function(dr) CInt(dr("PackedWeight")))
-            Dim totalMinSize As String = CStr((From dr In dt Where dr("GradeCode") = currentGrade AndAlso dr("IsWaste") Is Nothing AndAlso dr("ProductSizeCode") <> "BIN").Min(Function(dr) dr("ProductSizeCode")))
-            Dim totalMaxSize As String = CStr((From dr In dt Where dr("GradeCode") = currentGrade AndAlso dr("IsWaste") Is Nothing AndAlso dr("ProductSizeCode") <> "BIN").Max(Function(dr) dr("ProductSizeCode")))
+            Dim totalTotal As Decimal = (From dr In dt Where dr("GradeCode") = currentGrade AndAlso (IsDBNull(dr("IsWaste")) OrElse Not CBool(dr("IsWaste"))) AndAlso dr("ProductSizeCode") <> "BIN").Sum(Function(dr) dr.NzDec("PackedWeight"))
+            Dim totalMinSize As String = CStr((From dr In dt Where dr("GradeCode") = currentGrade AndAlso (IsDBNull(dr("IsWaste")) OrElse Not CBool(dr("IsWaste"))) AndAlso dr("ProductSizeCode") <> "BIN").Min(Function(dr) dr("ProductSizeCode")))
+            Dim totalMaxSize As String = CStr((From dr In dt Where dr("GradeCode") = currentGrade AndAlso (IsDBNull(dr("IsWaste")) OrElse Not CBool(dr("IsWaste"))) AndAlso dr("ProductSizeCode") <> "BIN").Max(Function(dr) dr("ProductSizeCode")))
 
             If newDT.Count Then
                 Dim dataFiltered As EnumerableRowCollection(Of DataRow) = newDT.CopyToDataTable.AsEnumerable()
@@ -70,7 +70,7 @@ Partial Public Class RunPackoutReportEvtaLia
                             cl.Borders = 0
                             If cl Is r.cells(0) Then
                                 cl.Borders = cl.Borders Or BorderSide.Left
-                            ElseIf cl Is tableDetail.Rows.LastRow.Cells(r.cells.Count - 1) Then
+                            ElseIf cl Is r.cells(r.cells.Count - 1) Then
                                 cl.Borders = cl.Borders Or BorderSide.Right
                             End If
                         Next
@@ -91,8 +91,8 @@ Partial Public Class RunPackoutReportEvtaLia
 
                     If totalTotal <> 0 Then
                         ' Share of the grade, with BIN sizes and waste rows left out of the grade
-                        ' weight. Each row's weight is converted with CInt before summing, so the
-                        ' grade weight is a whole number. Example: 120 kg on this line out of a
+                        ' weight. Each row's weight is summed as a decimal, so fractions are
+                        ' kept. Example: 120 kg on this line out of a
                         ' 600 kg grade gives 20.00%.
                         percentOfGradeSize = sum1 / totalTotal
                     Else
@@ -107,15 +107,15 @@ Partial Public Class RunPackoutReportEvtaLia
                 If CType(GetCurrentColumnValue("IsWaste"), Boolean) = True Then
                     XrTableCell7.ForeColor = Color.White
                     XrTableCell1.ForeColor = Color.White
-                    XrTableCell8.Text = Format((From dr In dt Where dr("GradeCode") = currentGrade AndAlso dr("IsWaste") = 1).Sum(Function(y) CType(y("PackedWeight"), Integer)), "#,0.00")
+                    XrTableCell8.Text = Format((From dr In dt Where dr("GradeCode") = currentGrade AndAlso Not IsDBNull(dr("IsWaste")) AndAlso CBool(dr("IsWaste"))).Sum(Function(y) CType(y("PackedWeight"), Integer)), "#,0.00")
 
                 Else
                     XrTableCell7.ForeColor = Color.Black 'The Default from Designer
                     XrTableCell1.ForeColor = Color.Black 'The Default from Designer
-                    XrTableCell8.Text = (From dr In dt Where dr("GradeCode") = currentGrade AndAlso dr("IsWaste") Is Nothing).Sum(Function(s) CType(s("TCEs"), Integer))
+                    XrTableCell8.Text = (From dr In dt Where dr("GradeCode") = currentGrade AndAlso (IsDBNull(dr("IsWaste")) OrElse Not CBool(dr("IsWaste")))).Sum(Function(s) CType(s("TCEs"), Integer))
                 End If
                 Dim nonWasteRows = From row In dt
-                                   Where row("GradeCode") = currentGrade AndAlso row("ProductSizeCode") = currentSize AndAlso row("IsWaste") Is Nothing
+                                   Where row("GradeCode") = currentGrade AndAlso row("ProductSizeCode") = currentSize AndAlso (IsDBNull(row("IsWaste")) OrElse Not CBool(row("IsWaste")))
 
                 ' Packed quantity counts only non-waste rows of the same grade and size, whatever
                 ' the IsWaste branch above did.
@@ -214,7 +214,7 @@ Partial Public Class RunPackoutReportEvtaLia
     Private Sub ReportFooter_BeforePrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles ReportFooter.BeforePrint
         ' At the report footer the current row is the last data row, so its comment is the one
         ' printed.
-        Dim comment As String = CType(GetCurrentColumnValue("PackoutReportComments"), String)
+        Dim comment As String = Convert.ToString(GetCurrentColumnValue("PackoutReportComments"))
         lblPackoutReportComments.Text = comment
     End Sub
 
@@ -279,10 +279,12 @@ Partial Public Class RunPackoutReportEvtaLia
 
 
     Private Sub PageHeader_BeforePrint(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PageHeader.BeforePrint
-        ' The label is never made visible again here. Once one page finds no comment, it stays
-        ' hidden for every later page.
+        ' The label is hidden on pages that find no comment and shown again on pages that have
+        ' one.
         If IsDBNull(GetCurrentColumnValue("Comments")) OrElse CType(GetCurrentColumnValue("Comments"), String) = "" Then
             Me.lblComment.Visible = False
+        Else
+            Me.lblComment.Visible = True
         End If
     End Sub
 

@@ -96,7 +96,7 @@ Partial Public Class RunPackoutReportFenmeBex
 
                 ' Each row counts in proportion to its share of the grade's packed weight. For
                 ' example, 60 kg at count 72 and 40 kg at count 80 give 0.6×72 + 0.4×80 = 75.2.
-                Dim weighingFactor As Decimal = dr.NzDec("PackedWeight") / totalPackedWeight
+                Dim weighingFactor As Decimal = If(totalPackedWeight = 0, 0D, dr.NzDec("PackedWeight") / totalPackedWeight)
 
                 liTotalMMCount += currentMMCount * weighingFactor
             Next

@@ -261,7 +261,11 @@ Partial Public Class RunPackoutReportFenmeBex
         sizeCodeLast = CStr((From dr In rowOfMarketableSizeLast Select (dr("ProductSizeCode"))).Max)
 
         ' CopyToDataTable throws on an empty sequence, so an empty match has to return before it.
-        If GradeOrChildMarketableDt.Count = 0 Then Return
+        If GradeOrChildMarketableDt.Count = 0 Then
+            lblPercentOfTotal.Text = String.Format("{0:0.00%}", gradePercentage)
+            lblPercentOfGrade.Text = String.Format("{0:0.00%}", totalPercentage)
+            Return
+        End If
 
 
         Dim dt2 = GradeOrChildMarketableDt.CopyToDataTable()
@@ -303,7 +307,9 @@ Partial Public Class RunPackoutReportFenmeBex
             End If
             ' For example, 300 out of a grade regrade total of 600 gives 0.5, which is shown as
             ' 50.00%.
-            totalPercentage = GradeOrChildMarketableWeight / CDec(totalMarketableWeight)
+            If totalMarketableWeight <> 0 Then
+                totalPercentage = GradeOrChildMarketableWeight / CDec(totalMarketableWeight)
+            End If
 
         End If
 

@@ -97,9 +97,9 @@ Public Class RunPackoutReportObvoToRun
 
             Dim timeElapsed = endDateTime.Subtract(startDateTime)
 
-            ' Whole hours are truncated and one is added to the minute part, so 95 minutes 30
-            ' seconds elapsed shows as "1h 36m".
-            lblTotalRunTime.Text = String.Format("{0}h {1}m", CInt(Math.Truncate(timeElapsed.TotalHours)), timeElapsed.Minutes + 1)
+            ' Whole hours and whole minutes are truncated, so 95 minutes 30
+            ' seconds elapsed shows as "1h 35m".
+            lblTotalRunTime.Text = String.Format("{0}h {1}m", CInt(Math.Truncate(timeElapsed.TotalHours)), timeElapsed.Minutes)
         Else
             lblTotalRunTime.Text = String.Empty
         End If
@@ -249,7 +249,7 @@ Public Class RunPackoutReportObvoToRun
     End Sub
 
     Private Sub GroupFooter4_BeforePrint(sender As Object, e As System.Drawing.Printing.PrintEventArgs) Handles GroupFooter4.BeforePrint
-        Dim comments As String = CType(Me.GetCurrentColumnValue("PackoutReportComments"), String)
+        Dim comments As String = Convert.ToString(Me.GetCurrentColumnValue("PackoutReportComments"))
         Me.lblPackoutReportComments.Text = comments
     End Sub
 End Class

@@ -493,7 +493,7 @@ Partial Class RunPackoutReportRicePresize
          Me.lblBUMade.ExpressionBindings.AddRange(New DevExpress.XtraReports.UI.ExpressionBinding() {New DevExpress.XtraReports.UI.ExpressionBinding("BeforePrint", "Text", "sumSum([Bushels])")})
          Me.lblBUMade.Multiline = True
          Me.lblBUMade.Name = "lblBUMade"
-         XrSummary1.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+         XrSummary1.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
          Me.lblBUMade.Summary = XrSummary1
          Me.lblBUMade.TextFormatString = "{0:N1}"
          Me.lblBUMade.Weight = 1.3628898966323189R

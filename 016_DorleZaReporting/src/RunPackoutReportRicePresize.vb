@@ -97,9 +97,10 @@ Public Class RunPackoutReportRicePresize
             lblTotalRunTime.Text = String.Empty
          Else
             Dim ts As TimeSpan = EndDateTime.Subtract(StartDateTime)
-            ' Hours are floored from TotalHours, so runs over a day stay in hours, and one is
-            ' added to the minute remainder. For example, 26h 15m 30s prints "26h 16m".
-            lblTotalRunTime.Text = String.Format("{0}h {1}m", CType(Math.Floor(ts.TotalHours), Int32), ts.Minutes + 1)
+            ' Any part minute rounds up to the next whole minute, and hours are taken from the
+            ' total minutes, so runs over a day stay in hours. For example, 26h 15m 30s prints "26h 16m".
+            Dim totalMinutes As Int64 = (ts.Ticks + TimeSpan.TicksPerMinute - 1) \ TimeSpan.TicksPerMinute
+            lblTotalRunTime.Text = String.Format("{0}h {1}m", totalMinutes \ 60, totalMinutes Mod 60)
          End If
 
       Else

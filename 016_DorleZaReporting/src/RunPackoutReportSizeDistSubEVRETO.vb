@@ -118,7 +118,7 @@ Public Class RunPackoutReportSizeDistSubEVRETO
                              Group By key = row("ProductSizeCode")
                          Into Group
                              Order By Group(0)("GradeCode")
-                             Select ProductSizeCode = key, Grade = Group(0)("GradeCode"), Kgs = Group.Sum(Function(z) CInt(z("PackedWeight")))).ToList
+                             Select ProductSizeCode = key, Grade = Group(0)("GradeCode"), Kgs = Group.Sum(Function(z) CInt(NzDec(z, "PackedWeight")))).ToList
 
                 xdsFieldName = "ProductSizeCode"
                 xrSizeDistChart.DataSource = yVariable
@@ -157,8 +157,8 @@ Public Class RunPackoutReportSizeDistSubEVRETO
                       Select Grade = key, Kgs = Group.Sum(Function(z) NzDec(z, "PackedWeight"))
                       Order By Grade).ToList
 
-        ' NzDec keeps fractional kilograms and counts a null weight as zero, unlike the CInt sums
-        ' in the size chart.
+        ' NzDec keeps fractional kilograms, unlike the CInt sums in the size chart. Both count a
+        ' null weight as zero.
         xrGradeDistChart.DataSource = grades
         xrGradeDistChart.Series(0).ColorDataMember = "Grade"
         xrGradeDistChart.Series(0).View.Colorizer = gradeColorizer

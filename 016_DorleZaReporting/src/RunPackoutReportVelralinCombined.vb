@@ -69,11 +69,12 @@ Partial Public Class RunPackoutReportVelralinCombined
 
         ' Read from the caller's table before DataSource is replaced. It is the latest run start
         ' moved to the end of its day.
-        _ytdStartDate = (From x In DirectCast(Me.DataSource, DataTable) Select CDate(x("StartDateTime")).EndOfDay).Max()
+        _ytdStartDate = (From x In DirectCast(Me.DataSource, DataTable) Select CDate(x("StartDateTime")).EndOfDay).DefaultIfEmpty().Max()
 
         Dim packoutReportData = New vw_RunPackoutSummaryReport(_sysArgs, Nothing).ListAsDataTable(packoutFilter)
-        ' CopyToDataTable throws when the view returns no rows.
-        _packoutReportDt = (From x In packoutReportData Order By x("Tag")).CopyToDataTable
+        ' An empty result keeps the view's columns with no rows.
+        Dim packoutRows = (From x In packoutReportData Order By x("Tag")).ToList
+        _packoutReportDt = If(packoutRows.Count > 0, packoutRows.CopyToDataTable, packoutReportData.Clone)
 
         _batchCodes = (From row In _packoutReportDt Select row.NzStr("BatchCode")).Distinct.ToList
 
@@ -84,8 +85,8 @@ Partial Public Class RunPackoutReportVelralinCombined
             If _packoutReportDt.Rows.Count > 0 Then
                 ' TotalPackedWeight repeats on every row of a packrun, so one value is taken per
                 ' run. For example, runs with 1200 and 800 give 2000 however many rows each has.
-                ' CInt rounds each value to a whole number.
-                tippedWeight = _packoutReportDt.AsEnumerable.GroupBy(Function(x) x("PackrunId")).Sum(Function(g) CInt(g.First()("TotalPackedWeight")))
+                ' CDec keeps each value's fractional part.
+                tippedWeight = _packoutReportDt.AsEnumerable.GroupBy(Function(x) x("PackrunId")).Sum(Function(g) CDec(g.First()("TotalPackedWeight")))
             End If
         End If
 
@@ -95,7 +96,7 @@ Partial Public Class RunPackoutReportVelralinCombined
         weightColumn.DefaultValue = tippedWeight
         _packoutReportDt.Columns.Add(weightColumn)
 
-        Dim pdv As DataView = _packoutReportDt.DefaultView
+        Dim pdv As New DataView(_packoutReportDt)
         If reportMode = CombinedPackoutReportFactory.ReportMode.Final Then
             ' In Final mode the main report drops regrade rows, but the grade subreport still gets
             ' every row from _packoutReportDt.
@@ -155,10 +156,11 @@ Partial Public Class RunPackoutReportVelralinCombined
             Dim packoutStartDate As Date = CType(CType(Me.GetCurrentColumnValue("StartDateTime"), Date).ToShortDateString, Date)
 
             Dim packoutReportTexts = New PackoutReportText(_sysArgs).ListAsPackoutReportTexts
+            lblPackoutReportText.Text = String.Empty
             If packoutReportTexts.Count > 0 Then
                 For Each prt In packoutReportTexts
-                    ' If several ranges match, the last one wins. If none match, the label keeps
-                    ' its previous text.
+                    ' If several ranges match, the last one wins. If none match, the label is
+                    ' left empty.
                     If packoutStartDate >= prt.PackedOnFrom And packoutStartDate <= prt.PackedOnTo Then
                         lblPackoutReportText.Text = prt.ReportText
                     End If

@@ -44,8 +44,8 @@ Public Class RunPackoutRicePresizePackedSubReport
                                 Me.tblHeader.Visible = False
                                 _hideHeader = True
                             Else
-                                Me.tblHeader.Visible = False
-                                _hideHeader = True
+                                Me.tblHeader.Visible = True
+                                _hideHeader = False
 
                                 _oldGrade = GetCurrentColumnValue("VarietyCode")
                             End If

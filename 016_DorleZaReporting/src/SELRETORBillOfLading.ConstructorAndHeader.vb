@@ -71,9 +71,9 @@ Partial Public Class SELRETORBillOfLading
         Dim addressLines As New Dictionary(Of String, String)
 
         If Not marketerRecord Is Nothing Then
-            ' CChar(vbCrLf) is the carriage return alone, so the report address is split on that
-            ' one character.
-            Dim withAddress As List(Of String) = marketerRecord.ReportAddress.Split(CChar(vbCrLf)).ToList()
+            ' The report address is split on a carriage return plus line feed, or on a carriage
+            ' return alone.
+            Dim withAddress As List(Of String) = marketerRecord.ReportAddress.Split(New String() {vbCrLf, vbCr}, StringSplitOptions.None).ToList()
 
             ' At most three lines are used, filling lblMarketerAddress1 to 3 in order; any further
             ' lines are dropped.

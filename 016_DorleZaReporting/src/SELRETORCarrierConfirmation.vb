@@ -75,7 +75,7 @@ Partial Public Class SELRETORCarrierConfirmation
 
     Private Sub ghSale_BeforePrint(sender As Object, e As Drawing.Printing.PrintEventArgs) Handles ghSale.BeforePrint
         ' The comments footer shows only when the current sale has comments.
-        If String.IsNullOrEmpty(GetCurrentColumnValue("CarrierConfirmationComments")) Then
+        If String.IsNullOrEmpty(Convert.ToString(GetCurrentColumnValue("CarrierConfirmationComments"))) Then
             gfSale.Visible = False
         Else
             gfSale.Visible = True

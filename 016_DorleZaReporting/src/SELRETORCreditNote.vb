@@ -89,7 +89,7 @@ Partial Public Class SELRETORCreditNote
 
     Private Sub gfDetail_BeforePrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles gfDetail.BeforePrint
         'Sum of Amount
-        Me.lblSumAmount.Text = Me._productLineTotal.ToString("c2")
+        Me.lblSumAmount.Text = (Me._productLineTotal * -1).ToString("c2")
     End Sub
 
     Private Sub gfOperationalCosts_BeforePrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles gfOperationalCosts.BeforePrint

@@ -70,6 +70,7 @@ Partial Public Class SELRETORPickTicket
             Exit Sub
         End If
 
+        gfPackagingMaterials.Visible = True
         subReport = xrPackagingMaterialSubReport
         ' A new subreport instance is bound to each despatch's list.
         subReport.ReportSource = New SELRETORSubPackagingMaterial

@@ -112,9 +112,9 @@ Partial Public Class SELRETORPickTicket
 
         despatchBO = Nothing
 
-        ' The notes section is hidden only when the comments compare equal to an empty string. A
-        ' comment of just spaces still shows it.
-        If GetCurrentColumnValue("PickTicketComments") = "" Then
+        ' The notes section is hidden only when the comments are null or compare equal to an empty
+        ' string. A comment of just spaces still shows it.
+        If Convert.ToString(GetCurrentColumnValue("PickTicketComments")) = "" Then
             ' Visibility is never set back to True, so once hidden the notes stay hidden for the
             ' rest of this report instance.
             lblNotes.Visible = False

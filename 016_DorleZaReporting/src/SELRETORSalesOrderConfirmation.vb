@@ -124,7 +124,7 @@ Partial Public Class SELRETORSalesOrderConfirmation
         Dim sqlQuery As String = "
             SELECT
                 SundryCostType.SundryCostTypeDescription AS [Operational Cost Type],
-                DespatchSundryCost.Quantity,
+                SUM(DespatchSundryCost.Quantity) AS Quantity,
                 DespatchSundryCost.Amount AS [Rate],
                 DespatchSundryCost.CreditToCustomer,
                 SUM(
@@ -137,7 +137,7 @@ Partial Public Class SELRETORSalesOrderConfirmation
             "
 
         ' Identical cost rows collapse into one row. Total sums Amount times Quantity across them,
-        ' but Quantity shows only one row's value. Two rows of 3 at 4.00 give Quantity 3 and Total
+        ' and Quantity sums across them too. Two rows of 3 at 4.00 give Quantity 6 and Total
         ' 24.00.
         Dim sqlGroup As String = "
             GROUP BY

@@ -935,7 +935,7 @@ Partial Class SalesSummary
         Me.XrTableCell24.StylePriority.UseFont = False
         Me.XrTableCell24.StylePriority.UsePadding = False
         Me.XrTableCell24.StylePriority.UseTextAlignment = False
-        XrSummary10.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary10.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.XrTableCell24.Summary = XrSummary10
         Me.XrTableCell24.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
         Me.XrTableCell24.Weight = 0.62016464901339211R
@@ -961,7 +961,7 @@ Partial Class SalesSummary
         Me.XrTableCell26.StylePriority.UsePadding = False
         Me.XrTableCell26.StylePriority.UseTextAlignment = False
         XrSummary11.FormatString = "{0:$0.00}"
-        XrSummary11.Running = DevExpress.XtraReports.UI.SummaryRunning.Page
+        XrSummary11.Running = DevExpress.XtraReports.UI.SummaryRunning.Report
         Me.XrTableCell26.Summary = XrSummary11
         Me.XrTableCell26.TextAlignment = DevExpress.XtraPrinting.TextAlignment.MiddleRight
         Me.XrTableCell26.Weight = 1.0645712293724556R

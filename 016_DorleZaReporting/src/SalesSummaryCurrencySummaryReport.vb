@@ -60,7 +60,7 @@ Public Class SalesSummaryCurrencySummaryReport
                     For Each grp In From dr In dtFiltered
                                     Group By DespatchRef = dr("DespatchRef") Into grpdr = Group
                                     Select grpdr
-                        transportCost += grp.FirstOrDefault()("TransportCost") 'sum by GROUPS
+                        transportCost += NzDec(grp.FirstOrDefault(), "TransportCost") 'sum by GROUPS
 
                     Next
 

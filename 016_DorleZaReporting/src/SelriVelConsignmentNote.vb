@@ -100,7 +100,9 @@ Partial Public Class SelriVelConsignmentNote
         Dim totalPallets As Integer = (From row In rows Select row.NzInt("PalletNumber")).Distinct.Count
         ReportHelper.SetLabelText(Me, lblTotalPallets.Name, totalPallets.ToString)
 
+        XrTableCell45.DataBindings.Clear()
         XrTableCell45.DataBindings.Add("Text", Nothing, "BrandDescription")
+        XrTableCell30.DataBindings.Clear()
         XrTableCell30.DataBindings.Add("Text", Nothing, "Instructions")
 
     End Sub
@@ -165,9 +167,9 @@ Partial Public Class SelriVelConsignmentNote
         Dim builder As New StringBuilder
 
         If Not String.IsNullOrEmpty(CStr(GetCurrentColumnValue("GardeLinAddress"))) Then
-            ' The free-text address is split on carriage return alone. Up to five lines are used,
-            ' extra lines are dropped, and missing lines stay empty.
-            Dim addressBuilder As String() = CStr(GetCurrentColumnValue("GardeLinAddress")).Split(Chr(13))
+            ' The free-text address is split on carriage return, with or without a following line
+            ' feed. Up to five lines are used, extra lines are dropped, and missing lines stay empty.
+            Dim addressBuilder As String() = CStr(GetCurrentColumnValue("GardeLinAddress")).Split(New String() {vbCrLf, vbCr}, StringSplitOptions.None)
             If addressBuilder.Count >= 1 Then destinationAddressLine0 = addressBuilder(0)
             If addressBuilder.Count >= 2 Then destinationAddressLine1 = addressBuilder(1)
             If addressBuilder.Count >= 3 Then destinationAddressLine2 = addressBuilder(2)
@@ -214,6 +216,8 @@ Partial Public Class SelriVelConsignmentNote
         Dim sourceAddressLine1 As String = String.Empty
         Dim sourceAddressLine2 As String = String.Empty
         Dim builder As New StringBuilder
+
+        XrTableCell16.DataBindings.Clear()
 
         ' A report address of "-1" is treated the same as no report address, and the source
         ' address is then built from the separate fields.

@@ -67,12 +67,12 @@ Public Class SupplierPaymentInvoice
                 Throw New Exception()
             End If
 
-            Dim Addressparts() = localSupplier.UniqueDescription.Split(vbCrLf)
+            Dim Addressparts() = localSupplier.UniqueDescription.Split(New String() {vbCrLf}, StringSplitOptions.None)
 
             ' Fills at most the first four supplier address cells, 0 to 3; any further parts of
             ' the description are not shown.
-            For i = 0 To Math.Min(Addressparts.Count - 1, 3)
-                ReportHelper.SetLabelText(Me, String.Format("lblSupplierAddress{0}", i), Addressparts(i))
+            For i = 0 To 3
+                ReportHelper.SetLabelText(Me, String.Format("lblSupplierAddress{0}", i), If(i < Addressparts.Count, Addressparts(i), ""))
             Next
         Catch ex As Exception
             ' Any failure, including a failed lookup, blanks cells 0 to 3 so an earlier invoice's
@@ -186,6 +186,10 @@ Public Class SupplierPaymentInvoice
         If costData.Rows.Count = 0 AndAlso applyGstToEntireInvoice = False Then
 
             tblTotals.Visible = False
+
+        Else
+
+            tblTotals.Visible = True
 
         End If
 

@@ -77,8 +77,8 @@ Public Class SupplierPaymentInvoiceCentral
 
             Dim addressLines As String() = supplierAddress.UniqueDescription.Split(ControlChars.CrLf)
             ' Only lblSupplierAddress0 to 3 exist; lines past the fourth are dropped.
-            For addressLineIndex = 0 To Math.Min(addressLines.Count - 1, 3)
-                ReportHelper.SetLabelText(Me, String.Format("lblSupplierAddress{0}", addressLineIndex), addressLines(addressLineIndex))
+            For addressLineIndex = 0 To 3
+                ReportHelper.SetLabelText(Me, String.Format("lblSupplierAddress{0}", addressLineIndex), If(addressLineIndex < addressLines.Count, addressLines(addressLineIndex), ""))
             Next
 
 

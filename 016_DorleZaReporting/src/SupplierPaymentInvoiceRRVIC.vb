@@ -72,7 +72,7 @@ Public Class SupplierPaymentInvoiceRRVIC
                 Throw New Exception
             End If
 
-            Dim addressItem() As String = buyerDetails.UniqueDescription.Split(ControlChars.CrLf)
+            Dim addressItem() As String = buyerDetails.UniqueDescription.Split(New String() {ControlChars.CrLf}, StringSplitOptions.None)
 
             ' Only four address labels exist, so any lines beyond the fourth are dropped.
             For rowIndex = 0 To Math.Min(addressItem.Count - 1, 3)
@@ -154,6 +154,7 @@ Public Class SupplierPaymentInvoiceRRVIC
         dv.RowFilter = String.Format("{0} AND LineType = 1 AND Total > 0", filterId)
         _costsDt = dv.ToTable()
         If dv.Count > 0 Then
+            Me.ghCosts.Visible = True
             AddThroughputCostBreakdown(_costsDt, paymentRunId, varietyId, supplierId, packrunId)
             FormatCosts(_costsDt)
 

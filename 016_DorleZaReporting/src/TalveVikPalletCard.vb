@@ -141,7 +141,8 @@ Public Class TalveVikPalletCard
                 Me.txtGrowerLineTotal.Text = dt.AsEnumerable().Sum(Function(row) row.NzInt("Quantity"))
             End If
         Catch ex As Exception
-
+            ' Logged so the failure is recorded; the card still prints, without grower lines.
+            _sysArgs.LogError(ex)
         End Try
     End Sub
 

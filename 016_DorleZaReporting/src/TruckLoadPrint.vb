@@ -26,6 +26,7 @@ Public Class TruckLoadPrint
 
             rpt.Print(printer)
         End Using
+        report.Dispose()
 
     End Sub
 

@@ -103,6 +103,7 @@ Public Class WebPortalReportHelper
             Return ReportHelper.CreateProductInventoryReport(sysArgs, args, filterText)
 
         Catch ex As Exception
+            If sysArgs IsNot Nothing Then sysArgs.LogError(ex)
             Return Nothing
         End Try
     End Function

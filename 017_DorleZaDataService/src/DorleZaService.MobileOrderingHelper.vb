@@ -55,7 +55,10 @@ Public Class MobileOrderingHelper
                 If mobileOrder.SyncGuid <> Nothing AndAlso mobileOrder.SyncGuid <> Guid.Empty Then
                     Dim orderId As Integer = IsOrderProcessed(mobileOrder.SyncGuid)
                     If orderId > 0 Then
-                        .OpenRecord(orderId)
+                        Dim openResult = .OpenRecord(orderId)
+                        If Not openResult.IsSuccessful Then
+                            Return openResult
+                        End If
                     Else
                         ' The sync record first stores the negative mobile id; it is rewritten
                         ' with the real order id only after the order and its lines have been
@@ -88,7 +91,18 @@ Public Class MobileOrderingHelper
                 mobileOrder.Id = .ID
                 mobileOrder.OrderNumber = .OrderNumber
 
-                CreateOrderLines(mobileOrder.OrderLines)
+                If mobileOrder.OrderLines IsNot Nothing Then
+                    For Each ol As MobileOrderLineModel In mobileOrder.OrderLines
+                        If ol.OrderId = mobileOrder.OldId Then
+                            ol.OrderId = mobileOrder.Id
+                        End If
+                    Next
+                End If
+
+                Dim linesResult = CreateOrderLines(mobileOrder.OrderLines)
+                If Not linesResult.IsSuccessful Then
+                    Return linesResult
+                End If
 
                 If syncResultId > 0 Then
                     UpdateSyncResult(syncResultId, mobileOrder.Id)
@@ -139,7 +153,10 @@ Public Class MobileOrderingHelper
                 Return mResult
             End If
 
-            UpdateOrderLines(mobileOrder.OrderLines)
+            mResult = UpdateOrderLines(mobileOrder.OrderLines)
+            If Not mResult.IsSuccessful Then
+                Return mResult
+            End If
 
         Catch ex As Exception
             Return New Torvovia.Core.MethodResult(ex)
@@ -212,7 +229,10 @@ Public Class MobileOrderingHelper
 
             'now update despatches
             For Each g In orderLines.GroupBy(Function(ol) ol.OrderId)
-                UpdateDespatches(g.Key, g.ToList)
+                mResult = UpdateDespatches(g.Key, g.ToList)
+                If Not mResult.IsSuccessful Then
+                    Return mResult
+                End If
             Next
         Catch ex As Exception
             Return New Torvovia.Core.MethodResult(ex)
@@ -239,6 +259,7 @@ Public Class MobileOrderingHelper
                         mResult = .OpenRecord(ol.Id)
                         If Not mResult.IsSuccessful Then
                             ol.AppendValidationErrors(mResult)
+                            Continue For
                         End If
 
                         ' A line with despatched packs is refused with a validation error and none

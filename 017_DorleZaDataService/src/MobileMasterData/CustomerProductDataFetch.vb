@@ -228,7 +228,8 @@ Namespace MobileMasterData
         Public Function FetchCurrentPricingPeriods() As List(Of Integer)
             Dim periodArgs = New CustomerPricingPeriod.FilterArguments
             With periodArgs
-                ' Only the end date is checked against the server's local time.
+                ' The start and end dates are checked against the server's local time.
+                .StartDate("<=") = Date.Now
                 .EndDate(">") = Date.Now
             End With
             Dim dt As DataTable = New CustomerPricingPeriod(_sysArgs, _dbTrans) _

@@ -1,5 +1,6 @@
 Imports System.Data
 Imports System.Data.Common
+Imports System.Linq
 Imports DorleZa.BusinessObjects
 Imports Torvovia.Core
 Imports Torvovia.Interfaces
@@ -40,7 +41,7 @@ Public Class OrderTemplateDataFetch
         fargs.Clear()
         ' Note: _lastConcurTimeStamp is EXCLUSIVE i.e. it will not be included in the output
         ' In general this is fine because we do not want to fetch this old record.
-        If _lastConcurTimeStamp IsNot Nothing Then fargs.ConcurTimeStamp(">") = _lastConcurTimeStamp
+        ' It is applied after parsing so a template is also returned when only its lines changed.
         ' Templates are chosen only by their own IncludeInMobileOrdering flag.
         fargs.IncludeInMobileOrdering("=") = True
         Dim whereClause As String = Data.CreateWhereFromArrayList(fargs)
@@ -48,8 +49,19 @@ Public Class OrderTemplateDataFetch
             Dim dataTable As DataTable = Data.ExecuteDataTable(_sysArgs, _dbTrans, cmd)
             ' An empty result returns early without any line queries.
             If dataTable.Rows.Count = 0 Then Return New List(Of MobileOrderTemplateModel)()
-            Return ParseOrderTemplates(dataTable)
+            Dim orderTemplates As List(Of MobileOrderTemplateModel) = ParseOrderTemplates(dataTable)
+            If _lastConcurTimeStamp Is Nothing Then Return orderTemplates
+            Return orderTemplates.Where(Function(t) IsAfterLastConcurTimeStamp(t.ConcurTimeStamp) OrElse
+                                            t.OrderTemplateLines.Any(Function(l) IsAfterLastConcurTimeStamp(l.ConcurTimeStamp))).ToList()
         End Using
+    End Function
+
+    Private Function IsAfterLastConcurTimeStamp(ByVal ts As Byte()) As Boolean
+        If ts Is Nothing Then Return False
+        For i As Integer = 0 To Math.Min(ts.Length, _lastConcurTimeStamp.Length) - 1
+            If ts(i) <> _lastConcurTimeStamp(i) Then Return ts(i) > _lastConcurTimeStamp(i)
+        Next
+        Return ts.Length > _lastConcurTimeStamp.Length
     End Function
 
     ''' <summary>
@@ -90,8 +102,7 @@ Public Class OrderTemplateDataFetch
             "
         Dim fargs As New OrderTemplateLine.FilterArguments()
         fargs.Clear()
-        ' Note: _lastConcurTimeStamp is EXCLUSIVE i.e. it will not be included in the output
-        If _lastConcurTimeStamp IsNot Nothing Then fargs.ConcurTimeStamp(">") = _lastConcurTimeStamp
+        ' All lines are returned so a sent template always carries its complete line list.
         fargs.OrderTemplateId("=") = orderTemplateId
         Dim whereClause As String = Data.CreateWhereFromArrayList(fargs)
         Using cmd As DbCommand = Data.CreateCommand(_sysArgs, _dbTrans, fargs, SQL, whereClause, String.Empty, String.Empty)

@@ -11,6 +11,7 @@ Public Class PackLabelPrinter
     Public Shared Sub PrintPackLabels(ByVal sysArgs As ISystemArguments, ByVal packs As List(Of Pack), ByVal userId As Integer)
 
         'process each pack and print their labels
+        If packs.Count = 0 Then Return
         Dim labelTypeId = packs(0).PackJob.LabelTypeId
         Dim printerDefaults As New LabelPrinterDefaults(sysArgs)
         With printerDefaults

@@ -196,10 +196,10 @@ Public Class PackjobPalletisePrintHelper
             Dim printingStationAreaId As Integer = locState.Item3
             Dim result As IMethodResult = Nothing
             'This line below actually returns a result...
+            ' EndInvoke returns the pack numbers from CreateFullPalletAsync. It is always called so
+            ' the call completes.
+            Dim packNumbers = (CType(callResult.AsyncDelegate, CreateFullPalletDelegate).EndInvoke(ar))
             If packJob.PrintPackLabels Then
-                ' EndInvoke returns the pack numbers from CreateFullPalletAsync. It is only called
-                ' when pack labels are wanted.
-                Dim packNumbers = (CType(callResult.AsyncDelegate, CreateFullPalletDelegate).EndInvoke(ar))
 
                 Dim packs As New List(Of Pack)
                 Dim printingStationArea As New PrintingStationArea(sysArgs)
@@ -215,7 +215,7 @@ Public Class PackjobPalletisePrintHelper
 
             End If
         Catch ex As Exception
-
+            CType(ar.AsyncState, Tuple(Of ISystemArguments, PackJob, Integer)).Item1.LogError(ex.ToString())
         End Try
 
     End Sub

@@ -163,11 +163,12 @@ Partial Public Class PrintingService
             childPallets.Add(pallet.Id)
 
             ' CopyToDataTable throws InvalidOperationException when the query yields no rows,
-            ' so a pallet with no transaction headers fails here. Headers are ordered newest
-            ' first and cover this pallet and its child pallets.
-            dtTransHeader =
+            ' so it is only called when there are headers; otherwise the empty table is kept.
+            ' Headers are ordered newest first and cover this pallet and its child pallets.
+            Dim orderedHeaders =
                 (From ds1 In (New TransHeader(_sysArgs).GetTransHeaderListForOriginalPalletEnquiry(childPallets, "PalletID"))
-                Order By ds1.NzDate("TransactionDate") Descending).CopyToDataTable
+                Order By ds1.NzDate("TransactionDate") Descending)
+            If orderedHeaders.Any() Then dtTransHeader = orderedHeaders.CopyToDataTable
             dtTransHeader.TableName = "TransactionHeaderData"
 
             ' Details for all headers are gathered into one table. Until a call yields rows,
@@ -186,6 +187,7 @@ Partial Public Class PrintingService
                     End If
                 End If
             Next
+            If dtTransDetail Is Nothing Then dtTransDetail = New DataTable
             dtTransDetail.TableName = "TransactionData"
 
             dtTreatmentHeader = New PalletTreatment(_sysArgs).ListAsDataTableByPalletId(childPallets, Now)
@@ -610,8 +612,8 @@ Partial Public Class PrintingService
                 Dim pallet As New Pallet(MainSysArgs, trans)
                 Dim palletIdList As New List(Of Integer)
 
-                ' If the pallet number does not open, no rework is done, yet the transaction
-                ' still commits and True is returned.
+                ' If the pallet number does not open, no rework is done and the call fails
+                ' without committing.
                 method = pallet.OpenRecordByPalletNumber(PalletNumber)
                 If method.Result = Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
                     palletIdList.Add(CInt(pallet.ID))
@@ -622,6 +624,8 @@ Partial Public Class PrintingService
                         trans.Rollback()
                         Throw New Exception(method.ErrorMessage)
                     End If
+                Else
+                    Throw New Exception(method.ErrorMessage)
                 End If
 
                 trans.Commit()
@@ -700,7 +704,10 @@ Partial Public Class PrintingService
             Dim label As New LabelType()
             ' With labelTypeId 0 or less, an unopened LabelType is passed to CreateLabel.
             If labelTypeId > 0 Then
-                label.OpenRecord(labelTypeId)
+                method = label.OpenRecord(labelTypeId)
+                If method.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then
+                    Throw New Exception(method.ErrorMessage)
+                End If
             End If
 
             Dim overrideForm As New LabelPrintOverrideValues

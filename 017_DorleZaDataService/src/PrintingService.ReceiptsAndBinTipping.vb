@@ -38,9 +38,9 @@ Partial Public Class PrintingService
             ' Packs are counted as at the current time.
             result = New Pack(MainSysArgs).RecordCountByPackJobId(packjobId, Now())
         Catch ex As Exception
-            ' Any failure returns 0, which the caller cannot tell apart from a pack job with
-            ' no packs.
-            result = 0
+            ' Any failure is passed on to the caller, so it cannot be mistaken for a pack job
+            ' with no packs.
+            Throw
         End Try
         Return result
     End Function

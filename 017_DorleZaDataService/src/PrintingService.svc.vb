@@ -135,13 +135,18 @@ Partial Public Class PrintingService
 
     Public Function UpdateOrderLinePrices(ByVal orderLinePrices As Dictionary(Of Integer, Decimal)) As Boolean Implements IPrintingService.UpdateOrderLinePrices
         Dim line As New OrderLine(MainSysArgs)
+        Dim allUpdated As Boolean = True
         For Each linePrice As KeyValuePair(Of Integer, Decimal) In orderLinePrices
             If line.OpenRecord(linePrice.Key).Result = IMethodResult.MethodResultStatus.Success Then
                 line.PricePerUnit = linePrice.Value
-                line.SaveRecord()
+                If line.SaveRecord().Result <> IMethodResult.MethodResultStatus.Success Then
+                    allUpdated = False
+                End If
+            Else
+                allUpdated = False
             End If
         Next
-        Return True
+        Return allUpdated
     End Function
 
     Public Function DespatchProducts(ByVal orderId As Integer, ByVal productData As Byte(), Optional ByRef errMsg As String = "", Optional ByRef unavailableStock As String() = Nothing) As Byte() Implements IPrintingService.DespatchProducts
@@ -149,7 +154,15 @@ Partial Public Class PrintingService
         Dim result As IMethodResult
         Dim products As DataTable = DorleZa.BusinessObjects.Util.GetDataTableFromCompressedBytes(productData)
         Dim despatchOrder As New Order(MainSysArgs)
-        despatchOrder.OpenRecord(orderId)
+        Dim orderOpenResult As IMethodResult = despatchOrder.OpenRecord(orderId)
+        If orderOpenResult.Result <> IMethodResult.MethodResultStatus.Success Then
+            errMsg = orderOpenResult.ErrorMessage
+            Return Nothing
+        End If
+        If Not despatchOrder.Despatches.Any() Then
+            errMsg = "No despatch found for order"
+            Return Nothing
+        End If
         Dim despatchId As Integer = CInt(despatchOrder.Despatches.First().ID)
 
         Dim despatchRows = products.AsEnumerable().Where(Function(dr) dr("UnitQuantity") > 0)

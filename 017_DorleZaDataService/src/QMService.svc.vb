@@ -158,6 +158,8 @@ Public Class QMService
                       "       Variety ON Planting.VarietyId = Variety.VarietyId " &
                       "   LEFT OUTER JOIN PackrunQCLot ON Packrun.PackrunId = PackrunQCLot.PackrunId"
 
+        If currentBatchsOnly Then sqlStmt &= " AND PackrunQCLot.Active = 1"
+
         Dim filterArguments As New DorleZa.BusinessObjects.Packrun.FilterArguments
         filterArguments.PackrunStatusId("=") = DorleZa.BusinessObjects.PackrunStatus.PackrunStatusIndex.Current
         filterArguments.Active("=") = True
@@ -651,6 +653,7 @@ Public Class QMService
 
             Dim filterArguments = New DorleZa.BusinessObjects.Pallet.FilterArguments
             filterArguments.PalletNumber("=") = palletNumber
+            filterArguments.AddParameter("Pack", "DeletedDate", Now, ">=")
             Dim palletWhereFilter As String = Torvovia.Core.Data.CreateWhereFromArrayList(filterArguments)
 
             Dim palletDataTable As DataTable
@@ -661,7 +664,6 @@ Public Class QMService
             End Using
             palletDataSet.Merge(palletDataTable)
 
-            filterArguments.AddParameter("Pack", "DeletedDate", Now, ">=")
             palletWhereFilter = Torvovia.Core.Data.CreateWhereFromArrayList(filterArguments)
 
             sqlStmt = "SELECT Pallet.PalletId, Pallet.PalletNumber, COUNT(Pack.PackID) AS Quantity, " &
@@ -670,7 +672,7 @@ Public Class QMService
                         "FROM SupplierModule INNER JOIN Supplier ON SupplierModule.SupplierId = Supplier.SupplierId " &
                         "INNER JOIN Pack INNER JOIN Pallet ON Pack.PalletID = Pallet.PalletId " &
                           "INNER JOIN PackJob ON Pack.PackJobID = PackJob.PackJobID INNER JOIN Packrun ON PackJob.PackrunID = Packrun.PackrunId " &
-                          "INNER JOIN Batch ON Pack.BatchId = Batch.BatchId INNER JOIN PackrunQCLot ON Packrun.PackrunId = PackrunQCLot.PackrunId " &
+                          "INNER JOIN Batch ON Pack.BatchId = Batch.BatchId LEFT OUTER JOIN PackrunQCLot ON Pack.PackrunQcLotId = PackrunQCLot.PackrunQCLotId " &
                           "INNER JOIN Planting ON Pack.PlantingID = Planting.PlantingId ON SupplierModule.SupplierModuleId = Planting.SupplierModuleId "
 
             whereStmt = " GROUP BY Pallet.PalletId, Pallet.PalletNumber, " &

@@ -472,7 +472,7 @@ Partial Public Class AppAuthenticate
   Public Function ListAsDataTable() As System.Data.DataTable
     ' Fetches the SQL Database Table into the DataTable. Returns primary key=ID, description=DESCRIPTION.
 
-    Return ListAsDataTable(New AppUserType.FilterArguments())
+    Return ListAsDataTable(New FilterArguments())
   End Function
 
   ''' <summary>
@@ -573,6 +573,8 @@ Partial Public Class AppAuthenticate
 
     Catch ex As Exception
       Throw ex
+    Finally
+      selectCommand.Dispose()
     End Try
   End Function
 

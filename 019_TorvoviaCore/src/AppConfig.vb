@@ -188,10 +188,9 @@ Public Class AppConfig
     Public Sub SetString(Branch As IAppConfig.zalbeRexBranchName, KeyName As String, Value As String) Implements IAppConfig.SetString
         Try
             Dim ParentNode As Xml.XmlNode = mXmlAppConfigDocument.Item("configuration").Item(Branch.ToString)
-            ' The // lookup spans the whole document, not only Branch, so a key already present in
-            ' another section is updated there. A missing Branch section is not created, and the
-            ' call throws.
-            Dim xmlNode As Xml.XmlNode = ParentNode.SelectSingleNode("//add[@key='" & KeyName & "']")
+            ' Only Branch's own add elements are searched, so a key of the same name in another
+            ' section is left alone. A missing Branch section is not created, and the call throws.
+            Dim xmlNode As Xml.XmlNode = ParentNode.SelectSingleNode("add[@key='" & KeyName & "']")
             If xmlNode Is Nothing Then
                 ElementAdd(ParentNode, KeyName, Value)
             Else
@@ -209,7 +208,7 @@ Public Class AppConfig
             If ParentNode Is Nothing Then
                 Throw New SystemException("Unable to find section in config file: " & Branch.ToString)
             End If
-            Dim xmlNode As Xml.XmlNode = ParentNode.SelectSingleNode("//add[@key='" & KeyName & "']")
+            Dim xmlNode As Xml.XmlNode = ParentNode.SelectSingleNode("add[@key='" & KeyName & "']")
             If xmlNode Is Nothing Then
                 ElementAdd(ParentNode, KeyName, Value.ToString)
             Else
@@ -224,7 +223,7 @@ Public Class AppConfig
     Public Function GetString(branch As IAppConfig.zalbeRexBranchName, keyName As String, defaultValue As String) As String Implements IAppConfig.GetString
         Try
             Dim ParentNode As Xml.XmlNode = mXmlAppConfigDocument.Item("configuration").Item(branch.ToString)
-            Dim xmlNode As Xml.XmlNode = ParentNode.SelectSingleNode("//add[@key='" & keyName & "']")
+            Dim xmlNode As Xml.XmlNode = ParentNode.SelectSingleNode("add[@key='" & keyName & "']")
             ' A value attribute that is present but empty returns an empty string, not
             ' defaultValue. Any failure, including a missing branch, returns defaultValue.
             If xmlNode Is Nothing Then Return defaultValue
@@ -242,7 +241,7 @@ Public Class AppConfig
         Try
             ParentNode = mXmlAppConfigDocument.Item("configuration").Item(branch.ToString)
             If ParentNode Is Nothing Then Return defaultValue
-            xmlNode = ParentNode.SelectSingleNode("//add[@key='" & KeyName & "']")
+            xmlNode = ParentNode.SelectSingleNode("add[@key='" & KeyName & "']")
             If xmlNode Is Nothing Then Return defaultValue
             ' CInt rounds fractional text, for example 2.5 to 2. Non-numeric or out-of-range text
             ' falls back to defaultValue.

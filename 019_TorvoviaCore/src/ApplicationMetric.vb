@@ -871,6 +871,13 @@ Partial Public Class ApplicationMetric
         ' Each row is found by the key in its first column, and a key that doesn't open gives a
         ' new record instead.
         If dat.OpenRecord(intId).Result <> IMethodResult.MethodResultStatus.OK Then dat.AddNew()
+        ' The list's captions (FetchList) are matched to the field names with their spaces
+        ' removed; its Session and Form columns hold SessionId and FormId.
+        For Each col As DataColumn In datTable.Columns
+          Dim fieldName As String = col.ColumnName.Replace(" ", "")
+          If fieldName = "Session" OrElse fieldName = "Form" Then fieldName &= "Id"
+          If fieldName <> PRIMARY_KEY_FIELDNAME AndAlso dat.mDataRow.Table.Columns.Contains(fieldName) Then dat.mDataRow(fieldName) = dr(col)
+        Next
         Dim methResult As IMethodResult = dat.SaveRecord(broadCastEvents)
         If methResult.Result <> IMethodResult.MethodResultStatus.OK Then
           ' A failing row doesn't stop the rest. All error messages are collected and returned

@@ -600,6 +600,8 @@ Partial Public Class ApplicationMetricActivity
             Return objs
         Catch ex As Exception
             Throw ex
+        Finally
+            cmd.Dispose()
         End Try
     End Function
 

@@ -1303,7 +1303,7 @@ Partial Public Class Audit
 
 	Public Sub CreateAudit(ByVal e As Torvovia.Interfaces.CreateAuditArguments) Implements IRadAudit.CreateAudit
 		Dim lines As New StringBuilder
-		lines.AppendLine(String.Format("<{0}>", Me.ObjectType))
+		lines.AppendLine(String.Format("<{0}>", e.ObjectType))
 		' Each column is passed to the business object's BeforeAuditColumnWrite before its line is
 		' appended. That object controls how the column appears in the snapshot.
 		For Each c As DataColumn In e.Row.Table.Columns
@@ -1311,7 +1311,7 @@ Partial Public Class Audit
 			e.AuditableBusinessObject.BeforeAuditColumnWrite(auditColumnArguments)
 			auditColumnArguments.AppendLine(lines)
 		Next
-		lines.AppendLine(String.Format("</{0}>", Me.ObjectType))
+		lines.AppendLine(String.Format("</{0}>", e.ObjectType))
 		CreateAudit(e.DbTrans, e.ObjectType, e.Action, lines.ToString)
 	End Sub
 

@@ -447,6 +447,11 @@ Public Overrides Function GetModuleTableData() As Interfaces.ModuleTableDataValu
                 If business.OpenRecord(rowId).Result <> IMethodResult.MethodResultStatus.Successful Then
                     business.AddNew()
                 End If
+                business.AzureActiveDirectoryApplicationName = Convert.ToString(row.Item("Name"))
+                business.ApplicationId = Convert.ToString(row.Item("Application ID"))
+                business.ReplyUrl = Convert.ToString(row.Item("Reply Url"))
+                business.Notes = Convert.ToString(row.Item("Notes"))
+                If Not IsDBNull(row.Item("Deleted Date")) Then business.DeletedDate = CType(row.Item("Deleted Date"), DateTime)
                 ' One business object is reused for every row. A failed row adds its message and
                 ' the loop carries on, so earlier rows stay saved even when the method returns
                 ' False.
@@ -525,7 +530,7 @@ Public Overrides Function GetModuleTableData() As Interfaces.ModuleTableDataValu
         ' SELECT * returns every column, which OpenRecordByDataReaderRow loads into a new object
         ' per row. All objects share this object's transaction.
         Dim fullSql As String = $"SELECT * FROM {TABLE_NAME}{whereSql}"
-        Dim cmd As Common.DbCommand = FilterArgsToDbCommand(SysArgs, fullSql, filterArgs)
+        Using cmd As Common.DbCommand = FilterArgsToDbCommand(SysArgs, fullSql, filterArgs)
         Try
             Using drOR As Common.DbDataReader = Data.ExecuteReader(SysArgs, mDbTransaction, cmd)
                 While drOR.Read
@@ -537,6 +542,7 @@ Public Overrides Function GetModuleTableData() As Interfaces.ModuleTableDataValu
         Catch ex As Exception
             Throw ex
         End Try
+        End Using
         Return list
     End Function
 

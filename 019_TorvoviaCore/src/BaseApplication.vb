@@ -222,8 +222,9 @@ Public MustInherit Class BaseApplication
   ''' Always targets the default connection. expectedVersion is passed on to the script runner.
   ''' </summary>
   Protected Overridable Function ExecuteResourceSqlScript(ByVal expectedVersion As String, ByVal asm As Assembly, ByVal resourceName As String) As Boolean
-    Dim resStream As New StreamReader(asm.GetManifestResourceStream(resourceName))
-    Return Data.SQLServerClient.UpdateSQLDatabaseFromStreamReader(mSysArgs.CoreApp.DefaultConnectionString, resStream, True, expectedVersion)
+    Using resStream As New StreamReader(asm.GetManifestResourceStream(resourceName))
+      Return Data.SQLServerClient.UpdateSQLDatabaseFromStreamReader(mSysArgs.CoreApp.DefaultConnectionString, resStream, True, expectedVersion)
+    End Using
   End Function
 
 #End Region

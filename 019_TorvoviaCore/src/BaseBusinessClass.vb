@@ -653,9 +653,9 @@ Partial Public MustInherit Class BaseBusinessClass
                                         End If
                                     End If
 
-                                    ' Each delete broadcasts its events and ignores warnings,
-                                    ' whatever arguments were passed in.
-                                    deleteResult = datObject.DeleteRecord(currentID, True, True)
+                                    ' Each delete follows the caller's broadcast and warning
+                                    ' arguments.
+                                    deleteResult = datObject.DeleteRecord(currentID, broadCastEvents, ignoreWarnings)
 
                                     ' Returning before Commit leaves the transaction to be
                                     ' disposed uncommitted, which rolls back the deletes done

@@ -30,8 +30,8 @@ Public MustInherit Class BaseBusinessObjectTester(Of T As {BaseBusinessClass})
 
 
     ''' <summary>
-    ''' A setup failure always ends the run, whatever ContinueTestingOnError says. Any later
-    ''' Return also skips CleanupTestEnvironment. Exceptions thrown by event handlers inside a
+    ''' A setup failure always ends the run, whatever ContinueTestingOnError says. A later
+    ''' step failure jumps straight to CleanupTestEnvironment. Exceptions thrown by event handlers inside a
     ''' Try are reported as that step's error.
     ''' </summary>
     Public Overridable Sub RunTests() Implements IBusinessObjectTester.RunTests
@@ -48,7 +48,7 @@ Public MustInherit Class BaseBusinessObjectTester(Of T As {BaseBusinessClass})
             RaiseEvent TestCompleted(Me, "AddRecordTest", "Record Added, Id = " & Me.BusinessObject.ID.ToString)
         Catch ex As Exception
             RaiseEvent TestError(Me, "AddRecordTest", ex)
-            If Not ContinueTestingOnError Then Return
+            If Not ContinueTestingOnError Then GoTo RunCleanup
         End Try
 
         Try
@@ -56,7 +56,7 @@ Public MustInherit Class BaseBusinessObjectTester(Of T As {BaseBusinessClass})
             OpenRecordTest()
         Catch ex As Exception
             RaiseEvent TestError(Me, "OpenRecordTest", ex)
-            If Not ContinueTestingOnError Then Return
+            If Not ContinueTestingOnError Then GoTo RunCleanup
         End Try
 
         Try
@@ -65,7 +65,7 @@ Public MustInherit Class BaseBusinessObjectTester(Of T As {BaseBusinessClass})
             RaiseEvent TestCompleted(Me, "UpdateRecordTest", "Updated Record Id = " & Me.BusinessObject.ID.ToString)
         Catch ex As Exception
             RaiseEvent TestError(Me, "UpdateRecordTest", ex)
-            If Not ContinueTestingOnError Then Return
+            If Not ContinueTestingOnError Then GoTo RunCleanup
         End Try
 
         Try
@@ -73,7 +73,7 @@ Public MustInherit Class BaseBusinessObjectTester(Of T As {BaseBusinessClass})
             FetchComboBoxListTest()
         Catch ex As Exception
             RaiseEvent TestError(Me, "FetchComboBoxListTest", ex)
-            If Not ContinueTestingOnError Then Return
+            If Not ContinueTestingOnError Then GoTo RunCleanup
         End Try
 
         Try
@@ -81,7 +81,7 @@ Public MustInherit Class BaseBusinessObjectTester(Of T As {BaseBusinessClass})
             FetchGridListTest()
         Catch ex As Exception
             RaiseEvent TestError(Me, "FetchGridListTest", ex)
-            If Not ContinueTestingOnError Then Return
+            If Not ContinueTestingOnError Then GoTo RunCleanup
         End Try
 
         Try
@@ -89,9 +89,10 @@ Public MustInherit Class BaseBusinessObjectTester(Of T As {BaseBusinessClass})
             DeleteRecordTest()
         Catch ex As Exception
             RaiseEvent TestError(Me, "DeleteRecordTest", ex)
-            If Not ContinueTestingOnError Then Return
+            If Not ContinueTestingOnError Then GoTo RunCleanup
         End Try
 
+RunCleanup:
         Try
             RaiseEvent BeginTest(Me, "CleanupTestEnvironment")
             CleanupTestEnvironment()

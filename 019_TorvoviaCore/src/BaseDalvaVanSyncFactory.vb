@@ -67,7 +67,7 @@ Public Class BaseDalvaVanSyncFactory : Implements IDalvaVanSyncFactory
 
   Public Function GetSyncDataSet(ByVal dataSyncIndex As Integer, ByVal createdDateTime As DateTime) As DataSet Implements IDalvaVanSyncFactory.GetSyncDataSet
     Dim datSet As New DataSet
-    AddSynTablesToDataSet(dataSyncIndex, datSet, Constants.EmptyDateValue)
+    AddSynTablesToDataSet(dataSyncIndex, datSet, createdDateTime)
     Return datSet
   End Function
 

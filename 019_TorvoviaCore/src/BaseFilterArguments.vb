@@ -306,16 +306,16 @@ Imports Torvovia.Interfaces
     ''' <param name="arithOperator">The arithmetic operator to use for the parameter.</param>
     ''' <remarks></remarks>
     Public Overridable Sub SetFilter(tableName As String, fieldName As String, dataType As DbType, value As Object, arithOperator As String)
-        ' The field name is used as the description, so GetFilterParametersDescription shows the
-        ' bare field name for filters set through this overload.
-        SetFilter(tableName, fieldName, dataType, value, arithOperator, fieldName)
+        ' An empty description is passed, so GetFilterParametersDescription builds the
+        ' "field operator value" text for filters set through this overload.
+        SetFilter(tableName, fieldName, dataType, value, arithOperator, "")
     End Sub
     Public Overridable Sub SetFilter(tableName As String, fieldName As String, dataType As DbType, value As Object, arithOperator As String, description As String)
 
         SetFilter(tableName, fieldName, dataType, value, arithOperator, description, fieldName, False)
     End Sub
     Public Overridable Sub SetFilter(tableName As String, fieldName As String, dataType As DbType, value As Object, Optional arithOperator As String = EQUALS_OPERATOR, Optional description As String = Nothing, Optional parameterName As String = Nothing)
-        ' A left-out description or parameter name falls back to the field name, as in the five-argument overload.
+        ' A left-out description or parameter name falls back to the field name.
         SetFilter(tableName, fieldName, dataType, value, arithOperator, If(description, fieldName), If(parameterName, fieldName), False)
     End Sub
     Public Overridable Sub SetFilter(tableName As String, fieldName As String, dataType As DbType, value As Object, arithOperator As String, description As String, parameterName As String, excludeFromDescription As Boolean)

@@ -243,7 +243,7 @@ Public Class CheckDigit
         Next
 
         Dim ParityDigitEven As Integer = 0
-        For iEven As Integer = number.Length - 2 To 1 Step -2
+        For iEven As Integer = number.Length - 2 To 0 Step -2
             ParityDigitEven += CInt(number.Substring(iEven, 1))
         Next
 
@@ -276,19 +276,22 @@ Public Class CheckDigit
         Dim i As Integer
 
         ' The candidate is the last character, which CalculateISBN10Checksum leaves out of the
-        ' sum, so the loop stops at the one digit that method returns.
+        ' sum, so the loop and the X check after it stop at the one character that method returns.
         For i = 0 To 9
             If ISBN_IsOkay(value & i.ToString) = True Then
                 Return value & i.ToString
             End If
         Next
+        If ISBN_IsOkay(value & "X") = True Then
+            Return value & "X"
+        End If
 
         Return value & "?" 'can't figure out check sum
     End Function
 
     ''' <summary>
     ''' Returns False when the digits differ. The last character is compared as given, so a trailing
-    ''' X or punctuation never matches.
+    ''' lowercase x or punctuation never matches.
     ''' </summary>
     Public Shared Function ISBN_IsOkay(strISBN As String) As Boolean
         '********************************************************
@@ -316,9 +319,9 @@ Public Class CheckDigit
             lngTotal = lngTotal + (lngPosition * Val(Mid(strISBN, lngPosition, 1)))
         Next
 
-        ' A remainder of 10 is returned as 0, so this never yields X.
+        ' A remainder of 10 is returned as X.
         If lngTotal Mod 11 = 10 Then
-            Return "0"
+            Return "X"
         Else
             Return Trim(CStr(lngTotal Mod 11))
         End If

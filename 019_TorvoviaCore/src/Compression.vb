@@ -39,6 +39,7 @@ Public Class Compression
 
         Dim fsOut As FileStream = File.Create(s)
         Dim ZipOutput As ZipOutputStream = New ZipOutputStream(fsOut) 'ZipOutputStream
+        Try
         ZipOutput.SetLevel(5)
 
         For Each f In filenamesToCompress
@@ -60,7 +61,13 @@ Public Class Compression
 
         ' This is set before Close, so closing the zip also closes fsOut.
         ZipOutput.IsStreamOwner = True
-        ZipOutput.Close()
+        Finally
+            Try
+                ZipOutput.Close()
+            Finally
+                fsOut.Close()
+            End Try
+        End Try
 
         'zip is left unlocked
 

@@ -101,11 +101,11 @@ Partial Public Class CoreApplication
                 mAppUser.AddNew()
             End If
             With mAppUser
-                ' The cached record is resynchronised with AppUserId on every access. -1 gives a
-                ' blank new record, any other differing id reopens that record, and a failed open
-                ' throws rather than returning a stale user.
+                ' The cached record is resynchronised with AppUserId on every access. Zero or a
+                ' negative id gives a blank new record, any other differing id reopens that record,
+                ' and a failed open throws rather than returning a stale user.
                 If CInt(.ID) <> AppUserId Then
-                    If AppUserId = -1 Then
+                    If AppUserId <= 0 Then
                         .AddNew()
                     Else
                         Dim MyResult As IMethodResult = .OpenRecord(AppUserId)
@@ -606,6 +606,7 @@ Partial Public Class CoreApplication
         ' Mirrors are listed under ApplicationVariables "Mirror_Configs" as names separated by
         ' semicolons.
         UpdateMirrorConfigs(myAppConfig.GetString(IAppConfig.zalbeRexBranchName.ApplicationVariables, "Mirror_Configs", ""), ConnectionString, encryptConnectionString)
+        Return True
 
     End Function
 
@@ -1407,6 +1408,7 @@ Partial Public Class CoreApplication
                 If .LdapSamAccountName.Length > 0 Then
                     ' allPrincipals is shared across groups. A user in several groups is counted
                     ' only under the first group that contributes them.
+                    addedCount = 0
                     Call CollectLDAPUsersForLDAPGroup(.LdapSamAccountName, allPrincipals, addedCount)
                     If sRes.Length > 0 Then
                         sRes.Append(vbCrLf)
@@ -1421,7 +1423,7 @@ Partial Public Class CoreApplication
         With dtAppUser
             ' Every existing LDAP user starts marked for deletion. Users still found in the
             ' directory are unmarked below, and the rest are deleted.
-            .Columns.Add(New DataColumn("delete") With {.DefaultValue = True})
+            .Columns.Add(New DataColumn("delete", GetType(Boolean)) With {.DefaultValue = True})
         End With
         Dim sbErrors As New System.Text.StringBuilder
         addedCount = 0

@@ -158,18 +158,21 @@ Namespace DapperBusinessObjects
 
 #Region " Model Specific Queries "
         Public Shared Function LogError(sysArgs As ISystemArguments, errorMessage As String) As IMethodResult
+            If sysArgs Is Nothing Then Return New MethodResult(IMethodResult.MethodResultStatus.Failed, "sysArgs is not set.")
             Return LogError(sysArgs, [Now], CInt(sysArgs.AppUserId), sysArgs.AppUserName,
                             BaseExceptionManager.CurrentMachineName, BaseExceptionManager.CurrentApplicationVersion,
                             "", errorMessage, "")
         End Function
 
         Public Shared Function LogError(sysArgs As ISystemArguments, ex As Exception) As IMethodResult
+            If sysArgs Is Nothing Then Return New MethodResult(IMethodResult.MethodResultStatus.Failed, "sysArgs is not set.")
             Return LogError(sysArgs, [Now], CInt(sysArgs.AppUserId), sysArgs.AppUserName,
                             BaseExceptionManager.CurrentMachineName, BaseExceptionManager.CurrentApplicationVersion,
                             ex.GetType.ToString, ex.Message, BaseExceptionManager.ExceptionToString(ex))
         End Function
 
         Public Shared Function LogError(sysArgs As ISystemArguments, errorMessage As String, ex As Exception) As IMethodResult
+            If sysArgs Is Nothing Then Return New MethodResult(IMethodResult.MethodResultStatus.Failed, "sysArgs is not set.")
             ' When no message is given, ex.ToString supplies it, which includes the type and stack
             ' trace.
             If String.IsNullOrEmpty(errorMessage) AndAlso ex IsNot Nothing Then

@@ -35,7 +35,7 @@ Partial Public Class TranslationText
             Public Overrides Function GetMappedFieldValue(ByVal fieldName As String) As Interfaces.IDapperMappedFieldInfo
                 Select Case fieldName
                     Case "TranslationTextID"
-                        Return New BaseQueryModel.MappedFieldInfo("FindText", TranslationTextId)
+                        Return New BaseQueryModel.MappedFieldInfo("TranslationTextID", TranslationTextId)
                     Case "FindText"
                         Return New BaseQueryModel.MappedFieldInfo("FindText", FindText)
                     Case "ReplaceText"

@@ -242,7 +242,9 @@ Namespace DapperBusinessObjects
             args.Add("key", key, "=", "", "")
             args.Add("transTypeId", transTypeId, "=", "", "")
 
-            Return Dap.ExecuteFirstOrDefault(Of String)(SQL_GetEnumMessage, args, String.Empty, "", "")
+            Dim message = Dap.ExecuteFirstOrDefault(Of String)(SQL_GetEnumMessage, args, String.Empty, "", "")
+            If String.IsNullOrEmpty(message) Then Return defaultMessage
+            Return message
 
 
         End Function

@@ -96,12 +96,27 @@ Public Class TranslatableControlModel
         End Set
     End Property
 
-    ''' <summary>
-    ''' Clone is not overridden here. A clone built from this blank instance carries only the base
-    ''' fields: key, creation time, timestamp and deleted date.
-    ''' </summary>
     Public Overrides Function CreateNewInstance() As Interfaces.IDapperEntityModel
         Return New TranslatableControlModel
+    End Function
+
+    ''' <summary>
+    ''' The base Clone copies the key, creation time, timestamp and deleted date; this copies the
+    ''' control's own settings.
+    ''' </summary>
+    Public Overrides Function Clone() As Interfaces.IDapperEntityModel
+        ' This narrowing holds only because CreateNewInstance returns a TranslatableControlModel.
+        Dim m As TranslatableControlModel = CType(MyBase.Clone, TranslatableControlModel)
+
+        m.ControlType = Me.ControlType
+        m.ChildControlsProperty = Me.ChildControlsProperty
+        m.TextProperty = Me.TextProperty
+        m.EnabledProperty = Me.EnabledProperty
+        m.VisibleProperty = Me.VisibleProperty
+        m.NameProperty = Me.NameProperty
+        m.KeyValueMember = Me.KeyValueMember
+        m.IsUserControl = Me.IsUserControl
+        Return m
     End Function
 
     Public Overrides Function GetPrimaryKeyFieldName() As String

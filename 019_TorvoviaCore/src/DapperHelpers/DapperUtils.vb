@@ -131,8 +131,8 @@ Public Class DapperUtils
         Dim cnn = GetConnection()
         Try
 
-            ' args must not be Nothing, because MaxRecordCount is read here before any null check.
-            If args.MaxRecordCount > 0 Then
+            ' args may be Nothing, in which case no TOP clause is added.
+            If args IsNot Nothing AndAlso args.MaxRecordCount > 0 Then
                 query = query.Trim()
                 If (query.ToLower().StartsWith("select")) Then
                     ' Substring(6) drops the leading "select" in any case. For example, "select
@@ -197,11 +197,11 @@ Public Class DapperUtils
         Dim cnn = GetConnection()
         Try
 
-            If args.MaxRecordCount > 0 Then
+            If args IsNot Nothing AndAlso args.MaxRecordCount > 0 Then
                 query = query.Trim()
-                ' Unlike the sync version, only an uppercase "SELECT " prefix gets the TOP clause.
-                ' args must not be Nothing here either.
-                If (query.StartsWith("SELECT ")) Then
+                ' Unlike the sync version, only a "SELECT " prefix followed by a space, in any case,
+                ' gets the TOP clause. args may be Nothing here too.
+                If (query.ToUpper().StartsWith("SELECT ")) Then
                     query = String.Format(" SELECT TOP({0}) {1}", args.MaxRecordCount, query.Substring(6))
                 End If
 

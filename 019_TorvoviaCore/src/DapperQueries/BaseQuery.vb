@@ -79,7 +79,8 @@ Namespace DapperQueries
 
         ''' <summary>
         ''' Types are matched by short type name. String gives "", Guid gives Guid.Empty, Date or
-        ''' DateTime gives the default Date, and anything else gets 0.
+        ''' DateTime gives the default Date, any other non-nullable value type gets its own default
+        ''' (0 of that type, False for Boolean), and anything else gets the Integer 0.
         ''' </summary>
         Private Function GetNullValue(pi As PropertyInfo) As Object
 
@@ -93,7 +94,11 @@ Namespace DapperQueries
                 Case "Date", "DateTime"
                     result = New Date()
                 Case Else
-                    result = 0
+                    If pi.PropertyType.IsValueType AndAlso Nullable.GetUnderlyingType(pi.PropertyType) Is Nothing Then
+                        result = Activator.CreateInstance(pi.PropertyType)
+                    Else
+                        result = 0
+                    End If
             End Select
 
             Return result

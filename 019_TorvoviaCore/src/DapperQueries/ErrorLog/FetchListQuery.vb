@@ -19,7 +19,7 @@ Namespace DapperQueries.ErrorLog
 
             ' The LEFT OUTER JOIN keeps error entries that have no matching AppUser row.
             Dim sql As String = "SELECT [Core].[ErrorLog].ErrorLogId AS [Id], [Core].[ErrorLog].ErrorTime, [AppUser].AppUserId, [AppUser].AppUserName AS [AppUserName], [Core].[ErrorLog].UserName AS [UserName], [Core].[ErrorLog].MachineName AS [MachineName], [Core].[ErrorLog].ApplicationVersion AS [ApplicationVersion], [Core].[ErrorLog].ExceptionType AS [ExceptionType], [Core].[ErrorLog].ErrorMessage AS [ErrorMessage], [Core].[ErrorLog].Submitted AS [Submitted], [Core].[ErrorLog].ConcurTimeStamp AS [ConcurTimeStamp] FROM [Core].[ErrorLog]  LEFT OUTER JOIN Core.[AppUser] ON [Core].[ErrorLog].[AppUserId] = Core.[AppUser].[AppUserId]"
-            sql = sql.Replace(", [Core.ErrorLog].ErrorMessage AS [ErrorMessage]", ", [Core.ErrorLog].ErrorMessage AS [Error Message], [Core.ErrorLog].StackTraceText AS [StackTrace] ")
+            sql = sql.Replace(", [Core].[ErrorLog].ErrorMessage AS [ErrorMessage]", ", [Core].[ErrorLog].ErrorMessage AS [ErrorMessage], [Core].[ErrorLog].StackTraceText AS [StackTrace] ")
 
             ' Here the filter comes from fargs.ToString(), not AsWhereText. Omitting fargs means
             ' no filter.

@@ -371,7 +371,12 @@ Partial Public NotInheritable Class Data
             ' The reader owns this connection. CloseConnection shuts the connection when the
             ' reader is closed, so the caller must close or dispose the reader or the connection
             ' stays open. Any connection already set on the command is replaced.
-            dr = dbCommand.ExecuteReader(System.Data.CommandBehavior.CloseConnection)
+            Try
+                dr = dbCommand.ExecuteReader(System.Data.CommandBehavior.CloseConnection)
+            Catch
+                conn.Dispose()
+                Throw
+            End Try
         Else
             ' Here the command runs on the transaction's connection, and the caller still has to
             ' close the reader.
@@ -921,7 +926,7 @@ Partial Public NotInheritable Class Data
                              filterParameters,
                              selectCommand,
                              where,
-                             "",
+                             orderBy,
                              groupByText)
 
     End Function
@@ -944,7 +949,7 @@ Partial Public NotInheritable Class Data
                               filterParameters,
                               selectCommand,
                               where,
-                              "",
+                              orderBy,
                               "",
                               useNumberedParameters)
 

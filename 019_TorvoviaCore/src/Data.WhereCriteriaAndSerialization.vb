@@ -71,7 +71,7 @@ Partial Public NotInheritable Class Data
             ' For numbered parameters, the WHERE clause is written as @p1, @p2 and so on in list
             ' order. This method must therefore be given the same list in the same order.
             If useNumberedParameters Then
-              objParam.CreateNumberedParameter(db, cmd)
+              If Not objParam.IsCustom Then objParam.CreateNumberedParameter(db, cmd)
             Else
               objParam.CreateParameter(db, cmd)
             End If
@@ -518,7 +518,7 @@ Partial Public NotInheritable Class Data
         Case "varbinary"
           Return DbType.Binary
         Case "varchar"
-          Return DbType.String
+          Return DbType.AnsiString
         Case "xml"
           Return DbType.Xml
         Case Else
@@ -554,8 +554,11 @@ Partial Public NotInheritable Class Data
           Return GetType(String)
 
         Case SqlDbType.DateTime, SqlDbType.SmallDateTime, SqlDbType.Date, _
-             SqlDbType.Time, SqlDbType.DateTime2
+             SqlDbType.DateTime2
           Return If(isNullable, GetType(DateTime?), GetType(DateTime))
+
+        Case SqlDbType.Time
+          Return If(isNullable, GetType(TimeSpan?), GetType(TimeSpan))
 
         Case SqlDbType.Decimal, SqlDbType.Money, SqlDbType.SmallMoney
           Return If(isNullable, GetType(Decimal?), GetType(Decimal))

@@ -458,11 +458,12 @@ Partial Public NotInheritable Class Data
 
                             If scriptLine_trim = "GO" Then
 
-                                mySqlCommand.CommandText = createScript
                                 ' Two GO lines in a row, or a GO on the first line, leave
-                                ' CommandText empty, and ExecuteNonQuery throws for an empty
-                                ' command.
-                                mySqlCommand.ExecuteNonQuery()
+                                ' nothing to run, so the empty batch is skipped.
+                                If Len(createScript) > 0 Then
+                                    mySqlCommand.CommandText = createScript
+                                    mySqlCommand.ExecuteNonQuery()
+                                End If
                                 createScript = ""
 
                             Else
@@ -550,9 +551,8 @@ Partial Public NotInheritable Class Data
 
                 Do Until (tempStr Is Nothing)
 
-                    ' Unlike the install loop, only an upper-case GO separates batches here; "go"
-                    ' stays in the batch text.
-                    scriptLine_trim = Trim(tempStr)
+                    ' As in the install loop, GO separates batches in any letter case.
+                    scriptLine_trim = UCase(Trim(tempStr))
 
                     If scriptLine_trim = "GO" Then
 
@@ -598,9 +598,9 @@ Partial Public NotInheritable Class Data
                     'handle [Core].[AppRegistry]
                     If TableExists(connectionString, sqlStr) = False Then
                         sqlStr = "[dbo].[Core.AppRegistry]"
-                        If TableExists(MySqlCommand.Connection.ConnectionString, sqlStr) = False Then
+                        If TableExists(connectionString, sqlStr) = False Then
                             sqlStr = "[dbo].[AppRegistry]"
-                            If TableExists(MySqlCommand.Connection.ConnectionString, sqlStr) = False Then
+                            If TableExists(connectionString, sqlStr) = False Then
                                 sqlStr = String.Empty
                             End If
                         End If
@@ -708,9 +708,9 @@ Partial Public NotInheritable Class Data
                         End If
 
                     Catch ex As Exception
-                        ' we know that the old one is missing in a new system world.
-                        ' so tag it for the fall into the new system and add a new value
-                        FirstTimeFlag = True
+                        ' The table was found above, so a failure here is not a missing row;
+                        ' it is passed on to the caller.
+                        Throw
 
                     End Try
 
@@ -834,19 +834,23 @@ Partial Public NotInheritable Class Data
             '   ALTER DATABASE Mark51Core_Regression 
             '   SET RECOVERY FULL WITH NO_WAIT
 
+            ' 120 seconds is the time-out this backup ran with while the time-out argument was
+            ' ignored (the default 30 quadrupled); a shorter one would fail backups that worked.
             If Data.SQLServerClient.BackupDatabaseToDisk(connectionString,
                 saveAsFile,
                 appendToBackupFile,
                 errorMessageReturned,
-                60) Then
+                120) Then
 
                 ' When CompressFile returns non-empty text the uncompressed backup is deleted; an
                 ' empty result leaves it in place.
-                If Len(Compression.CompressFile(saveAsFile)) > 0 Then
-                    ' something failed in the compression trying to delete a file that may or may not exist
-                    If File.Exists(saveAsFile) Then
-                        ' delete the source file
-                        File.Delete(saveAsFile)
+                If compressBackupFile Then
+                    If Len(Compression.CompressFile(saveAsFile)) > 0 Then
+                        ' something failed in the compression trying to delete a file that may or may not exist
+                        If File.Exists(saveAsFile) Then
+                            ' delete the source file
+                            File.Delete(saveAsFile)
+                        End If
                     End If
                 End If
 
@@ -931,8 +935,8 @@ Partial Public NotInheritable Class Data
 
                 cmd = New SqlCommand(sqlCmdTxt, cnn)
                 cmd.Parameters.AddWithValue("@SaveAsFile", saveAsFile)
-                ' quadruple the time-out in case we are running on a large database
-                cmd.CommandTimeout = cmd.CommandTimeout * 4  ' $$ see if this allows us to perform real world backups without a time out
+                ' use the caller's time-out in case we are running on a large database
+                cmd.CommandTimeout = timeout
                 cmd.ExecuteNonQuery()
                 cnn.Close()
 
@@ -1078,6 +1082,7 @@ Partial Public NotInheritable Class Data
 
                 ' restore the database from the backup file
                 cmd = cnn.CreateCommand
+                cmd.CommandTimeout = timeout
                 cmd.CommandText = "RESTORE DATABASE [" & dbName.Replace("]", "]]") & "] FROM DISK=@BackupFile"
                 cmd.Parameters.AddWithValue("@BackupFile", backupFileToRestore)
                 If forceOverwrite Then

@@ -26,9 +26,15 @@ Partial Public NotInheritable Class Data
             dbCommand.Connection = transaction.Connection
             dbCommand.Transaction = transaction
         End If
-        ' CloseConnection ties the connection's lifetime to the returned reader, so the caller
-        ' must close or dispose the reader to release the connection.
-        dataReader = Await dbCommand.ExecuteReaderAsync(CommandBehavior.CloseConnection)
+        ' Without a transaction, CloseConnection ties the connection's lifetime to the returned
+        ' reader, so the caller must close or dispose the reader to release the connection.
+        Dim behavior As CommandBehavior = If(transaction Is Nothing, CommandBehavior.CloseConnection, CommandBehavior.Default)
+        Try
+            dataReader = Await dbCommand.ExecuteReaderAsync(behavior)
+        Catch
+            If transaction Is Nothing Then dbCommand.Connection.Dispose()
+            Throw
+        End Try
 
         Return dataReader
     End Function
@@ -39,6 +45,12 @@ Partial Public NotInheritable Class Data
     ''' </summary>
     Public Shared Async Function ExecuteNonQueryAsync(ByVal sysArgs As ISystemArguments, ByVal transaction As DbTransaction, ByVal dbCommand As DbCommand) As Task(Of Integer)
         Dim result As Integer
+
+        If transaction IsNot Nothing Then
+            dbCommand.Connection = transaction.Connection
+            dbCommand.Transaction = transaction
+            Return Await dbCommand.ExecuteNonQueryAsync()
+        End If
 
         Using connection = sysArgs.Db.CreateConnection()
             Await connection.OpenAsync()
@@ -52,6 +64,13 @@ Partial Public NotInheritable Class Data
 
     Public Shared Async Function ExecuteScalarAsync(Of T)(ByVal sysArgs As Database, ByVal dbTransaction As DbTransaction, ByVal command As DbCommand, ByVal ifNull As T) As Task(Of T)
         Dim result As Object = Nothing
+
+        If dbTransaction IsNot Nothing Then
+            command.Connection = dbTransaction.Connection
+            command.Transaction = dbTransaction
+            result = Await command.ExecuteScalarAsync().ConfigureAwait(False)
+            Return Nz(result, ifNull)
+        End If
 
         Using connection = sysArgs.CreateConnection()
             Await connection.OpenAsync().ConfigureAwait(False)

@@ -290,13 +290,14 @@ Partial Public NotInheritable Class Data
     End Function
 
     ''' <summary>
-    ''' Builds a literal for a DataTable.Select filter. Strings are wrapped in single quotes; other
-    ''' types are inserted as CStr gives them.
+    ''' Builds a literal for a DataTable.Select filter. Strings are wrapped in single quotes, dates
+    ''' become #MM/dd/yyyy HH:mm:ss# in the invariant culture, and other types are inserted as CStr
+    ''' gives them.
     ''' </summary>
     Private Shared Function SelectExpressionAddDelimiters(datColumn As DataColumn, value As Object) As String
 
         Select Case datColumn.DataType.Name
-            Case "Date" : SelectExpressionAddDelimiters = "'" & Format(value, "dd/MM/yy") & "'"
+            Case "DateTime" : SelectExpressionAddDelimiters = "#" & CDate(value).ToString("MM/dd/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "#"
             Case "String" : SelectExpressionAddDelimiters = "'" & value & "'"
             Case Else : SelectExpressionAddDelimiters = CStr(value)
         End Select
@@ -634,7 +635,7 @@ Partial Public NotInheritable Class Data
                         Select Case dataColumn.DataType.ToString()
                             Case "System.String"
                                 csvRow.Append(""""c)
-                                csvRow.Append(DataRowValueToString(dataRow, dataColumn.ColumnName))
+                                csvRow.Append(DataRowValueToString(dataRow, dataColumn.ColumnName).Replace("""", """"""))
                                 csvRow.Append(""""c)
                             Case Else
                                 csvRow.Append(DataRowValueToString(dataRow, dataColumn.ColumnName))

@@ -101,9 +101,8 @@ Public Class DataSyncHelper
 
             Select Case syncMethod
 
-                ' Both merge methods run the same MERGE, which always includes WHEN NOT MATCHED BY
-                ' SOURCE THEN DELETE. The Boolean passed on only decides whether IDENTITY_INSERT
-                ' is switched on.
+                ' Both merge methods update matched rows. The Boolean passed on is True only for
+                ' MergeWithDeleteAndInserts, which also inserts and deletes rows.
                 Case DataSyncMethod.MergeFullUpdatesOnly, DataSyncMethod.MergeWithDeleteAndInserts
 
                     ' MERGE exists from SQL Server 2008, major version 10, onwards.
@@ -171,7 +170,7 @@ Public Class DataSyncHelper
     ''' Does the sync using Sql server 2008 onwards Merge statement
     ''' </summary>
     ''' <param name="bulkCopyDataTable"></param>
-    ''' <param name="identityInsertEnabled">Set to true if source db has it enabled</param>
+    ''' <param name="identityInsertEnabled">Set to true to also insert unmatched source rows and delete unmatched target rows</param>
     ''' <returns></returns>
     ''' <remarks></remarks>
     Private Shared Function DoSyncMergeUsingSQL2008ThereOn(dbConn As DbConnection, dbTrans As DbTransaction, bulkCopyDataTable As DataTable, identityInsertEnabled As Boolean) As IMethodResult
@@ -208,11 +207,11 @@ Public Class DataSyncHelper
             '
             Dim explicitIdentityInsertOn As String
             Dim explicitIdentityInsertOff As String
-            ' Lets the MERGE insert the source's explicit values into the first column when it is
-            ' an identity column. The MERGE's INSERT always lists that column.
+            ' Lets the MERGE insert the source's explicit values into the first column when the
+            ' table has an identity column. The MERGE's INSERT, used only in this mode, lists that column.
             If identityInsertEnabled Then
-                explicitIdentityInsertOn = "SET IDENTITY_INSERT " & tableName & " ON "
-                explicitIdentityInsertOff = "SET IDENTITY_INSERT " & tableName & " OFF "
+                explicitIdentityInsertOn = "IF OBJECTPROPERTY(OBJECT_ID('" & tableName & "'), 'TableHasIdentity') = 1 SET IDENTITY_INSERT " & tableName & " ON; "
+                explicitIdentityInsertOff = "IF OBJECTPROPERTY(OBJECT_ID('" & tableName & "'), 'TableHasIdentity') = 1 SET IDENTITY_INSERT " & tableName & " OFF "
             Else
                 explicitIdentityInsertOn = String.Empty
                 explicitIdentityInsertOff = String.Empty
@@ -289,27 +288,38 @@ Public Class DataSyncHelper
                 'OUTPUT $action, inserted.PersonID, deleted.PersonID;
                 'SET IDENTITY_INSERT ... OFF
                 '
+                Dim compareText As String = GetCompareTextForSQLMergeStatement(bulkCopyDataTable)
+                Dim whenClausesSQL As String = String.Empty
+                If compareText.Length > 0 Then
+                    whenClausesSQL = " WHEN MATCHED AND (" & compareText & ") THEN" _
+                        & " UPDATE SET " & GetUpdateSetTextForSQLMergeStatement(bulkCopyDataTable)
+                End If
+                If identityInsertEnabled Then
+                    whenClausesSQL &= " WHEN NOT MATCHED THEN INSERT " & GetInsertTextForSQLMergeStatement(bulkCopyDataTable) & _
+                        " WHEN NOT MATCHED BY SOURCE THEN" & _
+                        " DELETE"
+                End If
+
                 mergeStatementSQL = explicitIdentityInsertOn _
                     & "MERGE INTO " & tableName & " AS t" _
                     & " USING " & tempTableName & " AS s" _
                     & " ON t." & identName & " = s." & identName & _
-                    " WHEN MATCHED AND (" & GetCompareTextForSQLMergeStatement(bulkCopyDataTable) & ") THEN" _
-                    & " UPDATE SET " & GetUpdateSetTextForSQLMergeStatement(bulkCopyDataTable) & _
-                    " WHEN NOT MATCHED THEN INSERT " & GetInsertTextForSQLMergeStatement(bulkCopyDataTable) & _
-                    " WHEN NOT MATCHED BY SOURCE THEN" & _
-                    " DELETE" & _
+                    whenClausesSQL & _
                     " OUTPUT $action, inserted." & identName & ", deleted." & identName & ";" & _
                     explicitIdentityInsertOff
 
                 ' Column 0 of the DataTable is used as the key. Matched rows are updated only when
-                ' a non-binary column differs; unmatched source rows are inserted; target rows
-                ' absent from the source are deleted. An empty source table therefore empties the
-                ' target. The OUTPUT rows are discarded by ExecuteNonQuery.
+                ' a non-binary column differs. In insert and delete mode, unmatched source rows are
+                ' inserted and target rows absent from the source are deleted, so an empty source
+                ' table empties the target. The OUTPUT rows are discarded by ExecuteNonQuery. With
+                ' no WHEN clause the MERGE is not run.
                 sqlCmd.CommandText = mergeStatementSQL
                 '
                 '   We expect multiple rows to be returned
                 '
-                sqlCmd.ExecuteNonQuery()
+                If whenClausesSQL.Length > 0 Then
+                    sqlCmd.ExecuteNonQuery()
+                End If
 
                 '
                 '   And finally delete the temp table
@@ -453,8 +463,9 @@ Public Class DataSyncHelper
     End Function
 
     ''' <summary>
-    ''' Builds an OR of "t.col != s.col" for every column after the key, skipping byte-array
-    ''' columns. For example, ID, Name, Photo (Byte()) gives "t.Name != s.Name".
+    ''' Builds an OR of "t.col != s.col" (also true when exactly one side is NULL) for every
+    ''' column after the key, skipping byte-array columns. For example, ID, Name, Photo (Byte())
+    ''' gives one such test for Name.
     ''' </summary>
     Private Shared Function GetCompareTextForSQLMergeStatement(datTable As DataTable) As String
         '
@@ -473,7 +484,7 @@ Public Class DataSyncHelper
                     strBuild.Append(" OR ")
 
                 End If
-                strBuild.Append(String.Format("t.{0} != s.{0}", datTable.Columns.Item(i).ColumnName))
+                strBuild.Append(String.Format("(t.{0} != s.{0} OR (t.{0} IS NULL AND s.{0} IS NOT NULL) OR (t.{0} IS NOT NULL AND s.{0} IS NULL))", datTable.Columns.Item(i).ColumnName))
             End If
         Next
 
@@ -572,9 +583,9 @@ Public Class DataSyncHelper
         clone.WriteXml(iTextWriter, XmlWriteMode.IgnoreSchema)
         iHashInputStringWriter = iTextWriter.ToString
         '
-        '   Get the ASCII encoding of input string so that MD5 has can be computed
+        '   Get the UTF-8 encoding of input string so that MD5 has can be computed
         '
-        iHashInputBytes = System.Text.Encoding.ASCII.GetBytes(iHashInputStringWriter)
+        iHashInputBytes = System.Text.Encoding.UTF8.GetBytes(iHashInputStringWriter)
         '
         '   Now calculate the MD5 of the input bytes
         '
@@ -606,9 +617,9 @@ Public Class DataSyncHelper
         iHashInputStringWriter = iTextWriter.ToString
 
         '
-        '   Get the ASCII encoding of input string so that MD5 has can be computed
+        '   Get the UTF-8 encoding of input string so that MD5 has can be computed
         '
-        iHashInputBytes = System.Text.Encoding.ASCII.GetBytes(iHashInputStringWriter)
+        iHashInputBytes = System.Text.Encoding.UTF8.GetBytes(iHashInputStringWriter)
         '
         '   Now calculate the MD5 of the input bytes
         '

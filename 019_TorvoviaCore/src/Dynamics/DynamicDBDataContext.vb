@@ -6,6 +6,7 @@ Namespace Dynamics
 
 		Public Sub New(fileOrServerConnectionString As String)
 			MyBase.New(fileOrServerConnectionString)
+			OnCreated()
 		End Sub
 
 		Public Sub OnCreated()

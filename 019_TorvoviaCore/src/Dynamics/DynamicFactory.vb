@@ -190,7 +190,7 @@ Namespace Dynamics
                             Select Case column_columnType.ToString
                                 Case "System.String", "System.Byte[]"
                                 Case Else
-                                    column_columnType = GetType(Nullable(Of )).MakeGenericType(column_columnType)
+                                    If column_columnType.IsValueType Then column_columnType = GetType(Nullable(Of )).MakeGenericType(column_columnType)
                             End Select
                         End If
 

@@ -108,8 +108,9 @@ Namespace Dynamics
 		Private Function ConvertBitmapToByteArray(value As Bitmap) As Byte()
 			Dim result() As Byte
 			Using ms As New System.IO.MemoryStream
-				' Saving in RawFormat keeps the bitmap's own image format in the bytes.
-				value.Save(ms, value.RawFormat)
+				' Saving in RawFormat keeps the bitmap's own image format in the bytes; a bitmap
+				' created in memory has no such format and is saved as PNG.
+				value.Save(ms, If(value.RawFormat.Equals(System.Drawing.Imaging.ImageFormat.MemoryBmp), System.Drawing.Imaging.ImageFormat.Png, value.RawFormat))
 				result = ms.ToArray
 			End Using
 			Return result

@@ -356,10 +356,12 @@ Public Class Encrypt
     '* pre-expansion check         OK 20110924
     '* look for a network-path (.startswith("\\")
     '* OR look for a local-path containing a ":\"
-    If szBlock.StartsWith("\\") And Not _
-      IsNumeric(szBlock.Substring(2, 1)) Then
-    ElseIf Not IsNumeric(szBlock.Substring(0, 1)) And
-      szBlock.Substring(1, 2) = ":\" Then
+    If szBlock.Length > 2 Then
+      If szBlock.StartsWith("\\") And Not _
+        IsNumeric(szBlock.Substring(2, 1)) Then
+      ElseIf Not IsNumeric(szBlock.Substring(0, 1)) And
+        szBlock.Substring(1, 2) = ":\" Then
+      End If
     End If
     '* perform the decryption
     Try
@@ -657,6 +659,7 @@ Public Class Encrypt
       End Try
       '* write the results into a memorystream
       msOByteBlock.Write(nWriteVal, nOFFSET_ZERO, nReadVal)
+      msOByteBlock.SetLength(nReadVal)
       '* set the byte-array to the decrypted results
       byteBlock = Nothing
       byteBlock = msOByteBlock.ToArray
@@ -678,6 +681,8 @@ Public Class Encrypt
       mszErrorWindowsDescription = Err().Description
       mszErrorResourceDescription = "MDECYT_WIN_ERROR"
       FileToBlock = eCRYPTO_RESULT.crWindowsErrorOccured
+    Finally
+      fsOOutput.Close()
     End Try
     '* Clean up all the streams.
     nWriteVal = Nothing
@@ -798,6 +803,8 @@ Public Class Encrypt
       mszErrorWindowsDescription = Err().Description
       mszErrorResourceDescription = "MDECYT_WIN_ERROR"
       BlockToFile = eCRYPTO_RESULT.crWindowsErrorOccured
+    Finally
+      If Not (fsInput Is Nothing) Then fsInput.Close()
     End Try
     '* clean up all the streams.
     nWriteVal = Nothing

@@ -445,7 +445,7 @@ Partial Public Class FtpAccess : Inherits WelteLix.BaseBusinessClass
             .Columns.Add(datColUnique)
 
             'FTPAccessDirectionId
-            datColUnique = New DataColumn(FieldNames.FtpAccessDirectionId, GetType(Integer)) : datColUnique.DefaultValue = -1
+            datColUnique = New DataColumn(FieldNames.FtpAccessDirectionId, GetType(Integer)) : datColUnique.DefaultValue = 0
             .Columns.Add(datColUnique)
 
             'FTPAddress

@@ -44,7 +44,7 @@ Partial Public Class FtpAccessDirection
 		Dim fieldName As String
 
 		Select Case m.Name
-			Case "ID"
+			Case "ID", "Id"
 				fieldName = PRIMARY_KEY_FIELDNAME
 			Case "FtpAccessDirectionName"
 				fieldName = DISPLAY_FIELDNAME
@@ -470,6 +470,7 @@ Partial Public Class FtpAccessDirection
 					If .OpenRecord(ID).Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then
 						.AddNew()
 					End If
+					.FtpAccessDirectionName = CStr(dRow.Item(1))
 
 					rslt = .SaveRecord(broadCastEvents)
 					' A failed row does not stop the loop; its error is collected and the

@@ -437,7 +437,7 @@ Partial Public Class FtpAccessLog
 			col = New DataColumn("Details", GetType(String)) : col.DefaultValue = "" : .Columns.Add(col)
 			col = New DataColumn("MachineName", GetType(String)) : col.DefaultValue = "" : .Columns.Add(col)
 			col = New DataColumn(DISPLAY_FIELDNAME, GetType(String)) : col.DefaultValue = "" : .Columns.Add(col)
-			col = New DataColumn("AppUserId", GetType(Integer)) : col.DefaultValue = -1 : .Columns.Add(col)
+			col = New DataColumn("AppUserId", GetType(Integer)) : col.DefaultValue = 0 : .Columns.Add(col)
 			col = New DataColumn("DeletedDate", GetType(DateTime)) : col.DefaultValue = Interfaces.Constants.EmptyDateValue : .Columns.Add(col)
 			' No default here, so new rows hold DBNull until SaveRecord sets the creation time.
 			col = New DataColumn("CreatedDateTime", GetType(DateTime)) : .Columns.Add(col)
@@ -678,6 +678,9 @@ Partial Public Class FtpAccessLog
 				Dim methRes As Interfaces.IMethodResult = rec.OpenRecord(id)
 				' Deletion is done by user control. (Refer to method - DeleteRecordOK)
 				If Not methRes.Result = Interfaces.IMethodResult.MethodResultStatus.Success Then rec.AddNew()
+				For Each col As DataColumn In datTable.Columns
+					If rec.mDataRow.Table.Columns.Contains(col.ColumnName) Then rec.mDataRow(col.ColumnName) = row(col)
+				Next
 				methRes = rec.SaveRecord(broadCastEvents)
 				If Not methRes.Result = Interfaces.IMethodResult.MethodResultStatus.Success Then SB.AppendLine(methRes.ErrorMessage)
 			Next

@@ -41,7 +41,7 @@ Partial Public Class FtpAccessLogType
   ''' </summary>
   Public Shared Function GetPropertysFieldName(ByVal m As System.Reflection.MemberInfo) As String
     Select Case m.Name
-      Case "ID"
+      Case "ID", "Id"
         Return PRIMARY_KEY_FIELDNAME
       Case "FtpAccessLogTypeCode"
         Return "FTPAccessLogTypeCode"
@@ -397,7 +397,7 @@ Partial Public Class FtpAccessLogType
     Return True
   End Function
   Public Function ListAsDataTable() As DataTable
-    Return ListAsDataTable(New AppUserType.FilterArguments)
+    Return ListAsDataTable(New FtpAccessLogType.FilterArguments)
   End Function
   Public Function ListAsDataTable(ByVal filterArgs As IFilterArguments) As DataTable
     Dim fieldList As String
@@ -447,7 +447,7 @@ Partial Public Class FtpAccessLogType
     fieldList = String.Format("SELECT * FROM {0}{1}", Me.TABLE_NAME, whereSQL)
     ' The WHERE text is built from the same filterArgs that supply the command parameters, so the
     ' two must stay in step.
-    Dim dbComm As System.Data.Common.DbCommand = Me.FilterArgsToDbCommand(Me.SysArgs, fieldList, filterArgs)
+    Using dbComm As System.Data.Common.DbCommand = Me.FilterArgsToDbCommand(Me.SysArgs, fieldList, filterArgs)
     Try
       Using dr As System.Data.Common.DbDataReader = Data.ExecuteReader(Me.SysArgs, Me.mDbTransaction, dbComm)
         Dim obj As FtpAccessLogType
@@ -461,6 +461,7 @@ Partial Public Class FtpAccessLogType
     Catch ex As System.Exception
       Throw ex
     End Try
+    End Using
   End Function
   Public Overrides ReadOnly Property TableName As String
     Get

@@ -141,7 +141,7 @@ Public Class EncryptionHelper
                     End Using
                 End Using
             Catch ex As Exception
-                Return String.Empty
+                Throw
             End Try
             cypher.Clear()
         End Using
@@ -176,7 +176,7 @@ Public Class EncryptionHelper
                     End Using
                 End Using
             Catch ex As Exception
-                Return Nothing
+                Throw
             End Try
             cypher.Clear()
         End Using

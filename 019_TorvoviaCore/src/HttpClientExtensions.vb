@@ -18,9 +18,9 @@ Public Module HttpClientExtensions
         Try
             response = client.SendAsync(request).Result
         Catch ex As Exception
-            '
-            '   Dont do anything here
-            '
+            response.StatusCode = System.Net.HttpStatusCode.ServiceUnavailable
+            ' ReasonPhrase rejects line breaks (e.g. ObjectDisposedException's message has one).
+            response.ReasonPhrase = ex.Message.Replace(vbCr, " ").Replace(vbLf, " ")
         End Try
 
         Return response

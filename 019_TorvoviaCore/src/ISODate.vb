@@ -197,7 +197,7 @@ Public Class ISODate
         Dim Year As Integer = 1
         Dim Week As Integer = 1
         Year = Value.Year
-        Week = ToISOWeek(Value, True)
+        Week = ToISOWeek(Value, False)
 
         If ((Week >= 52) AndAlso (Value.Day <= 3)) Then
             ' In case the Date is January 1, 2 or 3,
@@ -222,6 +222,9 @@ Public Class ISODate
     Public Shared Function ToISOWeek(ByVal Value As DateTime, ByVal autoRound As Boolean) As Integer
         Dim Week As Integer = 1
         Dim GregorianCalenderUSEnglish As New GregorianCalendar(GregorianCalendarTypes.USEnglish)
+        If Value.DayOfWeek >= DayOfWeek.Monday AndAlso Value.DayOfWeek <= DayOfWeek.Wednesday Then
+            Value = Value.AddDays(3)
+        End If
         Week = GregorianCalenderUSEnglish.GetWeekOfYear(Value, System.Globalization.CalendarWeekRule.FirstFourDayWeek, DayOfWeek.Monday)
 
         If autoRound AndAlso (Week > 52) Then
@@ -290,7 +293,7 @@ Public Class ISODate
     ''' Returns the String-Representation of this ISODate.
     ''' </summary>
     ''' <returns></returns>
-    Public Overloads Function ToString() As String
+    Public Overloads Overrides Function ToString() As String
         Return String.Format(ISODATE_STRING_FORMAT, Me.Year, Me.Week.ToString("D2"), Me.Day)
     End Function
 
@@ -311,7 +314,7 @@ Public Class ISODate
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Shared Function ISOWeeksPerYear(ByVal year As Integer) As Integer
-        Return ToISOWeek(New DateTime(year, 12, 31), False)
+        Return ToISOWeek(New DateTime(year, 12, 28), False)
     End Function
 
 
@@ -338,12 +341,12 @@ Public Class ISODate
     Public Shared Function ToDate(ByVal isoString As String) As DateTime?
 
 
-        If Not IsIsoDate(isoString) Then Return Nothing
-
         ' Converts old ISODate Format yyyywwd to yyyyWwwd
         If Len(isoString) = 6 Then
             isoString = isoString.Substring(0, 4) & "0" & isoString.Substring(4, 2)
         End If
+
+        If Not IsIsoDate(isoString) Then Return Nothing
 
         Return ISODate.ToDate(New ISODate(isoString))
 

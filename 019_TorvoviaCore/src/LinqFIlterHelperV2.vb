@@ -23,7 +23,7 @@ Public Class LinqFilterHelperV2
         ' Call the method informaiton and pass the type array to get a method to 
         ' represent the where clause.
         ' Method info contains an Expression tree for queries. 
-        Dim methodExpression As System.Linq.Expressions.MethodCallExpression = Expression.Call(source.GetType(), "Where", TypeArray, source.Expression, p)
+        Dim methodExpression As System.Linq.Expressions.MethodCallExpression = Expression.Call(GetType(System.Linq.Queryable), "Where", TypeArray, source.Expression, p)
         ' CreateQuery returns the non-generic IQueryable, so callers have to cast back to
         ' IQueryable(Of T) themselves.
         Return source.Provider.CreateQuery(methodExpression)
@@ -70,7 +70,7 @@ Public Class LinqFilterHelperV2
 
         Dim Body As Expression = Nothing
 
-        ' When fps is Nothing or empty, Body stays Nothing and no condition is added.
+        ' When fps is Nothing or empty, no condition is added and Body becomes a constant True below.
         If fps IsNot Nothing Then
             For Each fp As Interfaces.IFilterParameter In fps
                 Dim exp As Expression = Nothing
@@ -78,7 +78,7 @@ Public Class LinqFilterHelperV2
                 If TypeOf (fp.FieldValue) Is IList Then
                     exp = GetIListExpression(fp, itemType, e)
                 Else
-                    exp = GetOperatorSpecificExpression(fp, itemType, e)
+                    exp = GetOperatorSpecificExpression(fp, itemType, Expression.Property(e, itemType.GetProperty(fp.FieldName, BindingFlags.IgnoreCase Or BindingFlags.Instance Or BindingFlags.Public)))
                 End If
 
                 If Body Is Nothing Then
@@ -94,7 +94,10 @@ Public Class LinqFilterHelperV2
         ' Create the lamdaExpression with the two parameters
         ' p(POCO class created at run time) uses parameter expressions e and Body
         ' Result -->  p  new definition Func <c,bool> 
-        Dim lambda As Expression = Expression.Lambda(CType(GetRunTimeClass(itemType), Type), Body, New ParameterExpression() {e})
+        If Body Is Nothing Then
+            Body = Expression.Constant(True)
+        End If
+        Dim lambda As Expression = Expression.Lambda(GetType(Func(Of ,)).MakeGenericType(itemType, GetType(Boolean)), Body, New ParameterExpression() {e})
         Return lambda
 
     End Function
@@ -108,7 +111,7 @@ Public Class LinqFilterHelperV2
         Dim vals = New List(Of Object)(DirectCast(fp.FieldValue, IList)).ToArray
         ' The values are cast to the property's type so Contains matches it exactly. An element of
         ' another type makes Cast throw when the list is built.
-        Dim lst = Helper.GetTypedList(DirectCast(fp.FieldValue, IList))
+        Dim lst = Helper.GetTypedList(vals)
         Dim mi = lst.GetType.GetMethod("Contains")
         'This will form "fieldname in" clause and adds field name to Argument
         Dim inexp As Expression = Expression.Call(Expression.Constant(lst), mi, Expression.Property(pe, pi.Name))
@@ -129,7 +132,7 @@ Public Class LinqFilterHelperV2
         ' is compared with its type's default. An Integer property is compared with 0, a String
         ' with Nothing.
         If fp.IsNull IsNot Nothing Then
-            val = Expression.Constant(Helper.GetNullableObject)
+            val = Expression.Constant(If(Helper Is Nothing, Nothing, Helper.GetNullableObject), pi.PropertyType)
             Select Case fp.IsNull.Value
                 Case False
                     result = Expression.NotEqual(prop, val)

@@ -65,7 +65,7 @@ Public Class LinqFilterHelper(Of T)
 				'this value is indication of multiple value search (like ComboBox with EnableMultiSelect = True)
 				Dim values = New System.Collections.Generic.List(Of Object)(CType(fp.FieldValue, System.Collections.IList)).ToArray()
 				'be sure that type matches with property type!
-				Dim typedList = helper.GetTypedList(CType(fp.FieldValue, System.Collections.IList))
+				Dim typedList = helper.GetTypedList(values)
 				Dim contains = typedList.[GetType]().GetMethod("Contains")
 				' Builds typedList.Contains(item.Property), which a LINQ provider can turn
 				' into an IN test.

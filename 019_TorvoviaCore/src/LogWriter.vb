@@ -42,7 +42,7 @@ Public Class LogWriter
         End If
 
         ' Create a full pathname for the log file.
-        mszLogFileName = Path.Combine(logFileFolder, logNameSuffix & "_" & Format(System.DateTime.Now, "yyyyMMddhhmm") & ".log")
+        mszLogFileName = Path.Combine(logFileFolder, logNameSuffix & "_" & Format(System.DateTime.Now, "yyyyMMddHHmm") & ".log")
 
         ' create a log file and add log messages.
 

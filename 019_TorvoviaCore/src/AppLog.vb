@@ -1222,7 +1222,7 @@ Partial Public Class AppLog
         orderBy = ""
         sql = "SELECT  " &
         "[Core].[AppLog].AppLogID As [ID], [Core].[AppLog].AppLogType AS [Type] FROM [Core].[AppLog]"
-        orderBy = " ORDER BY ." & "[Core].[AppLog].AppLogType ASC"
+        orderBy = " ORDER BY " & "[Core].[AppLog].AppLogType ASC"
       Case Else
         Throw New SystemException("filterArgs.OptionalStringArgument not supported.")
     End Select

@@ -592,7 +592,7 @@ Imports MethodResultStatus = Torvovia.Interfaces.IMethodResult.MethodResultStatu
                         If broadCastEvents Then Broadcast(rsAction, value)
                         retResult = New MethodResult(MethodResultStatus.Success)
                     Catch ex As Exception
-                        ' SqlExceptions with this error code get the foreign-key message built by
+                        ' SqlExceptions with this error number get the foreign-key message built by
                         ' CoreApplication. All other exceptions get the generic message.
                         If TypeOf ex Is SqlClient.SqlException AndAlso CType(ex, SqlClient.SqlException).Number = 547 Then
                             Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)

@@ -1296,11 +1296,14 @@ Public Class AppRegistry
                 ' Nothing names become "", so both parameters always carry a value.
                 MyDb.AddInParameter(myDbCommand, "BranchName", DbType.String, If(BranchName, String.Empty))
                 MyDb.AddInParameter(myDbCommand, "KeyName", DbType.String, If(KeyName, String.Empty))
+                Dim scalar As Object
                 If MyDbTransaction Is Nothing Then
-                    Return CInt(MyDb.ExecuteScalar(myDbCommand))
+                    scalar = MyDb.ExecuteScalar(myDbCommand)
                 Else
-                    Return CInt(MyDb.ExecuteScalar(myDbCommand, MyDbTransaction))
+                    scalar = MyDb.ExecuteScalar(myDbCommand, MyDbTransaction)
                 End If
+                If scalar Is Nothing OrElse IsDBNull(scalar) Then Return DefaultValue
+                Return CInt(scalar)
             End Using
         Catch
             Return DefaultValue
@@ -1504,18 +1507,19 @@ Public Class AppRegistry
     End Sub
 
     Public Shared Sub CreateDatabaseTable(ByVal connectString As String, ByVal databaseName As String)
-        Dim SqlTable As String = "CREATE TABLE [dbo].[AppRegistry] (" _
+        Dim SqlTable As String = "CREATE TABLE [Core].[AppRegistry] (" _
                               & "[AppRegistryID] [int] IDENTITY(1,1) NOT NULL," _
                               & "[AppRegistryBranchName] [nvarchar] (100) NOT NULL ," _
                               & "[KeyName] [nvarchar] (100) NOT NULL ," _
                               & "[KeyValue] [nvarchar] (100) NOT NULL ," _
                               & "[XMLValue] [ntext] NULL ," _
                               & "[CreatedDateTime] [datetime] NOT NULL ," _
-                              & "[ConcurTimeStamp] [timestamp] NOT NULL " _
+                              & "[ConcurTimeStamp] [timestamp] NOT NULL ," _
+                              & "[AppImage] [image] NULL " _
                               & ") ON [PRIMARY] TEXTIMAGE_ON [PRIMARY]"
         ' Runs after CREATE TABLE, since the default and the primary key need the table to
         ' exist.
-        Dim SqlAlter As String = "ALTER TABLE [dbo].[AppRegistry] ADD " _
+        Dim SqlAlter As String = "ALTER TABLE [Core].[AppRegistry] ADD " _
                               & "CONSTRAINT [DF_AppRegistry_CreatedDateTime] DEFAULT (getdate()) FOR [CreatedDateTime]," _
                               & "CONSTRAINT [PK_AppRegistry] PRIMARY KEY CLUSTERED(" _
                               & "[AppRegistryID]" _
@@ -1530,6 +1534,8 @@ Public Class AppRegistry
                 ' "a]b" becomes "USE [a]]b]". The USE applies to the later commands because
                 ' they run on this same connection.
                 cmd.CommandText = "USE [" & Replace(databaseName, "]", "]]") & "]"
+                cmd.ExecuteNonQuery()
+                cmd.CommandText = "IF SCHEMA_ID(N'Core') IS NULL EXEC(N'CREATE SCHEMA [Core]')"
                 cmd.ExecuteNonQuery()
                 cmd.CommandText = SqlTable
                 cmd.ExecuteNonQuery()
@@ -1573,8 +1579,9 @@ Public Class AppRegistry
         If Not String.IsNullOrEmpty(fileName) Then
             ' Create an image, converts it to a JPEG compressed image, converts it to a string an sends it to the application registry
             ' -----
-            Dim image As Image = Image.FromFile(fileName)
-            CompanyLogo = image
+            Using image As Image = Image.FromFile(fileName)
+                CompanyLogo = image
+            End Using
 
         End If
     End Sub
@@ -1608,8 +1615,9 @@ Public Class AppRegistry
         Else
             Dim result As String = ""
             Using ms As New IO.MemoryStream()
-                Dim bmpImage As New Bitmap(value)
-                bmpImage.Save(ms, ImageFormat.Jpeg)
+                Using bmpImage As New Bitmap(value)
+                    bmpImage.Save(ms, ImageFormat.Jpeg)
+                End Using
                 ms.Flush()
                 ms.Position = 0
                 result = Convert.ToBase64String(ms.ToArray)
@@ -1633,7 +1641,9 @@ Public Class AppRegistry
 
             Using ms As New IO.MemoryStream(decodedImageToBytes)
                 ms.Position = 0     'Move to first byte
-                result = Image.FromStream(ms)
+                Using streamImage As Image = Image.FromStream(ms)
+                    result = New Bitmap(streamImage)
+                End Using
             End Using
             Return result
         End If
@@ -2419,8 +2429,7 @@ Public Class AppRegistry
         ' Converts an Image to an Ole Byte string
         '==========
         Try
-            ' Set before anything can fail, so a Nothing image, or an exception raised while
-            ' saving, leaves the one-byte array {0}.
+            ' Set before anything else, so a Nothing image leaves the one-byte array {0}.
             ReDim ByteArr(0)
             If Not NewImage Is Nothing Then
 
@@ -2439,7 +2448,7 @@ Public Class AppRegistry
             End If
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 

@@ -286,10 +286,10 @@ Partial Public Class AppUser
     <DisplayName("Activation")>
     Public Property ActivationGuid() As Nullable(Of Guid)
         Get
-            ' A DBNull column reads back as Guid.Empty, not as an empty Nullable, so HasValue
-            ' is True for every value read through this getter.
+            ' A DBNull column reads back as an empty Nullable, so HasValue is False for a
+            ' NULL column.
             If IsDBNull(mDataRow(FieldNames.ActivationGuid)) Then
-                Return Guid.Empty
+                Return Nothing
             Else
                 Return CType(mDataRow(FieldNames.ActivationGuid), Guid)
             End If
@@ -864,10 +864,10 @@ Partial Public Class AppUser
         ' The change date moves to now only when password validation is active, which means a
         ' different password was assigned to a saved record. Otherwise the stored date is
         ' written back unchanged.
-        MyDb.AddInParameter(MyDbCommand, FieldNames.PasswordChangedDate, DbType.Date, If(SkipPasswordValidation, PasswordChangedDate, Now))
-        MyDb.AddInParameter(MyDbCommand, FieldNames.AccountLockedDate, DbType.Date, Me.AccountLockedDate)
+        MyDb.AddInParameter(MyDbCommand, FieldNames.PasswordChangedDate, DbType.DateTime, If(SkipPasswordValidation, PasswordChangedDate, Now))
+        MyDb.AddInParameter(MyDbCommand, FieldNames.AccountLockedDate, DbType.DateTime, Me.AccountLockedDate)
         MyDb.AddInParameter(MyDbCommand, FieldNames.AuthenticationStrikeCount, DbType.Int32, Me.AuthenticationStrikeCount)
-        MyDb.AddInParameter(MyDbCommand, FieldNames.LastLoginAttempt, DbType.Date, Me.LastLoginAttempt)
+        MyDb.AddInParameter(MyDbCommand, FieldNames.LastLoginAttempt, DbType.DateTime, Me.LastLoginAttempt)
 
     End Sub
 
@@ -1830,9 +1830,11 @@ Partial Public Class AppUser
         Me.AppUserConnection.UpdateAppUserConnectionForLogin(CInt(Me.ID), System.Environment.MachineName)
 
         'Set global ID
+        Dim previousAppUserId = mSysArgs.AppUserId
+        Dim previousAppUserName = mSysArgs.AppUserName
         With mSysArgs
-            ' The session user ID and name are set before the password-age check, so they are
-            ' already assigned when the Expired branch below resets the record.
+            ' The session user ID and name are set before the password-age check, and the
+            ' Expired branch below restores their earlier values when it refuses the login.
             .AppUserId = Me.ID
             .AppUserName = Me.LogonName
         End With
@@ -1856,8 +1858,13 @@ Partial Public Class AppUser
                     ' expiring password is still accepted but returns that message as a
                     ' warning.
                     Case UserAuthentication.PasswordAgeValidationResult.Expired
+                        LastLoginAttempt = Now
+                        AuthenticationStrikeCount = 0
+                        SaveRecord()
+                        mSysArgs.AppUserId = previousAppUserId
+                        mSysArgs.AppUserName = previousAppUserName
                         Me.AddNew()
-                        returnResult = New MethodResult(MethodResultStatus.Failed, szWarningMessage)
+                        Return New MethodResult(MethodResultStatus.Failed, szWarningMessage)
                     Case UserAuthentication.PasswordAgeValidationResult.Expiring
                         MyBase.SaveRecordAudit(IRadAudit.AuditAction.ActionAppUserLogin)
                         returnResult = New MethodResult(MethodResultStatus.Successful) With {.WarningMessage = szWarningMessage}

@@ -559,7 +559,7 @@ Partial Public Class AppUserGroup
     End Function
 
     Protected Overrides Sub SaveRecordDbCommandCreateAddParameters(ByRef MyDb As Database, ByVal MyDbCommand As DbCommand, bIsInsert As Boolean)
-        MyDb.AddInParameter(MyDbCommand, DISPLAY_FIELDNAME, DbType.AnsiString, Me.AppUserGroupName) 'NVARCHAR
+        MyDb.AddInParameter(MyDbCommand, DISPLAY_FIELDNAME, DbType.String, Me.AppUserGroupName) 'NVARCHAR
         MyDb.AddInParameter(MyDbCommand, "DeletedDate", DbType.Date, Me.DeletedDate)
         MyDb.AddInParameter(MyDbCommand, "LDAPSamAccountName", DbType.String, LdapSamAccountName)
 

@@ -845,7 +845,7 @@ Partial Public Class AppUserRegistry
 
                 ' LEFT OUTER JOIN keeps registry rows whose user does not exist, with a null
                 ' App User column. FetchList uses an INNER JOIN and leaves such rows out.
-                SqlString = "SELECT  [Core].[AppUserRegistry].AppUserRegistryId AS [ID], AppUser.AppUserName AS [App User], [Core].[AppUserRegistry].BranchName AS [Branch Name], [Core].[AppUserRegistry].KeyName AS [Key Name] FROM [Core].[AppUserRegistry]  LEFT OUTER JOIN AppUser ON [Core].[AppUserRegistry].AppUserId = AppUser.AppUserId"
+                SqlString = "SELECT  [Core].[AppUserRegistry].AppUserRegistryId AS [ID], AppUser.AppUserName AS [App User], [Core].[AppUserRegistry].BranchName AS [Branch Name], [Core].[AppUserRegistry].KeyName AS [Key Name] FROM [Core].[AppUserRegistry]  LEFT OUTER JOIN [Core].[AppUser] AS AppUser ON [Core].[AppUserRegistry].AppUserId = AppUser.AppUserId"
 
 
                 ListSqlOrderBy = " ORDER BY AppUser.AppUserName ASC, [Core].[AppUserRegistry].BranchName ASC, [Core].[AppUserRegistry].KeyName ASC"

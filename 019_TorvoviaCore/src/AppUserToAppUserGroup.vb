@@ -854,7 +854,7 @@ Partial Public Class AppUserToAppUserGroup
                 groupBySQL = ""
                 orderBySQL = ""
                 selectSQL = "SELECT  [Core].[AppUserToAppUserGroup].AppUserToAppUserGroupID AS [ID], AppUser.AppUserName AS [App User], AppUserGroup.AppUserGroupName AS [App User Group] FROM [Core].[AppUserToAppUserGroup] " &
-                            " LEFT OUTER JOIN AppUser ON [Core].[AppUserToAppUserGroup].AppUserId = AppUser.AppUserId LEFT OUTER JOIN AppUserGroup ON [Core].[AppUserToAppUserGroup].AppUserGroupId = AppUserGroup.AppUserGroupId"
+                            " LEFT OUTER JOIN [Core].[AppUser] ON [Core].[AppUserToAppUserGroup].AppUserId = AppUser.AppUserId LEFT OUTER JOIN [Core].[AppUserGroup] ON [Core].[AppUserToAppUserGroup].AppUserGroupId = AppUserGroup.AppUserGroupId"
                 orderBySQL = " ORDER BY AppUser.AppUserName ASC, AppUserGroup.AppUserGroupName ASC"
             Case Else
                 Throw New SystemException("filterArgs.OptionalStringArgument not supported.")

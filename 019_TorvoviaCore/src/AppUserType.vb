@@ -244,7 +244,7 @@ Imports System.ComponentModel.DataAnnotations
 			' Each read creates a new AppUser manager in the same transaction and queries again.
 			' Nothing is cached.
 			Dim mAppUserMgr As New AppUser(mSysArgs, mDbTransaction)
-			Return mAppUserMgr.ListAsAppUsersByAppUserTypeId(CInt(ID), CreatedDateTime)
+			Return mAppUserMgr.ListAsAppUsersByAppUserTypeId(CInt(ID), Now)
 		End Get
 
 	End Property

@@ -210,7 +210,7 @@ Public MustInherit Class BaseDapperBusinessObject(Of TKey, TModel As BaseDapperE
         DbTransaction = dbTrans
 
         ' Dap gets the same transaction. The parameterless constructor leaves SysArgs and Dap
-        ' unset, and they are only assigned here.
+        ' unset; SetDbTransaction creates Dap from SysArgs when it is still unset.
         Dap = New DapperUtils(sysArgs, dbTrans)
 
     End Sub
@@ -226,7 +226,11 @@ Public MustInherit Class BaseDapperBusinessObject(Of TKey, TModel As BaseDapperE
         ' The direct connection calls use DbTransaction while Dap uses its own copy, so both must
         ' be set together.
         DbTransaction = dbTrans
-        Dap.DbTrans = dbTrans
+        If Dap Is Nothing Then
+            Dap = New DapperUtils(SysArgs, dbTrans)
+        Else
+            Dap.DbTrans = dbTrans
+        End If
     End Sub
 
     Public Sub SetDefaults() Implements IDapperBusinessObject.SetDefaults
@@ -443,7 +447,7 @@ Public MustInherit Class BaseDapperBusinessObject(Of TKey, TModel As BaseDapperE
         End If
 
         ' Is New Value Equal to Original Value
-        If oldValue.Equals(newValues(oldFieldName)) Then
+        If Object.Equals(oldValue, newValues(oldFieldName)) Then
             Return True
         End If
 
@@ -658,12 +662,12 @@ Public MustInherit Class BaseDapperBusinessObject(Of TKey, TModel As BaseDapperE
 
             ' Permission checks and children are handled before the main row, so a refusal leaves
             ' the main row untouched.
-            Dim r As IMethodResult = Me.DeleteRecordOk(Me.Model.Id, ignoreWarnings)
+            Dim r As IMethodResult = Me.DeleteRecordOk(id, ignoreWarnings)
             If r.IsSuccessful = False Then
                 Return r
             End If
 
-            r = Me.DeleteChildren(Me.Model.Id)
+            r = Me.DeleteChildren(id)
             If r.IsSuccessful = False Then
                 Return r
             End If
@@ -697,6 +701,7 @@ Public MustInherit Class BaseDapperBusinessObject(Of TKey, TModel As BaseDapperE
             If ex.Number = 547 Then
                 Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
             End If
+            Return New MethodResult("Error Deleting '" & Me.TableName & "' Record: " & ex.Message, ex)
         Catch ex As Exception
             Return New MethodResult("Error Deleting '" & Me.TableName & "' Record: " & ex.Message, ex)
         End Try
@@ -810,9 +815,9 @@ Public MustInherit Class BaseDapperBusinessObject(Of TKey, TModel As BaseDapperE
     End Function
 
     Private Function IDapperBusinessObject_ListIsUnique(models As IEnumerable(Of IDapperQueryModel), model As IDapperQueryModel) As Boolean Implements IDapperBusinessObject.ListIsUnique
-        If TypeOf model Is TModel Then
-            ' Only the single model's type is checked before the list is cast.
-            Return ListIsUnique(CType(CType(models, IEnumerable(Of TModel)), IEnumerable(Of IDapperQueryModel)), model)
+        If TypeOf model Is IDapperQueryModel Then
+            ' The list is passed on as it is.
+            Return ListIsUnique(models, model)
         Else
             Throw New ArgumentException("Failed to check if list is unique: invalid list of models")
         End If
@@ -1054,7 +1059,7 @@ Public MustInherit Class BaseDapperBusinessObject(Of TKey, TModel As BaseDapperE
 
     Public Function GetAssemblyQualifiedNameOfModel() As String Implements IDapperBusinessObject.GetAssemblyQualifiedNameOfModel
 
-        Return Me.GetType.AssemblyQualifiedName
+        Return GetType(TModel).AssemblyQualifiedName
 
     End Function
 

@@ -1090,11 +1090,16 @@ Public Class ComputerRegistry
                 MyDb.AddInParameter(MyDbCommand, "BranchName", DbType.AnsiString, BranchName)
                 MyDb.AddInParameter(MyDbCommand, "KeyName", DbType.String, KeyName)
                 ' With no transaction, the query runs outside any transaction.
+                Dim result As Object
                 If MyDbTransaction Is Nothing Then
-                    Return CInt(MyDb.ExecuteScalar(MyDbCommand))
+                    result = MyDb.ExecuteScalar(MyDbCommand)
                 Else
-                    Return CInt(MyDb.ExecuteScalar(MyDbCommand, MyDbTransaction))
+                    result = MyDb.ExecuteScalar(MyDbCommand, MyDbTransaction)
                 End If
+                If result Is Nothing OrElse IsDBNull(result) Then
+                    Return DefaultValue
+                End If
+                Return CInt(result)
             End Using
         Catch ex As Exception
             Return DefaultValue
@@ -1236,12 +1241,12 @@ Public Class ComputerRegistry
     End Sub
 
     ''' <summary>
-    ''' This overload has no computer name argument. It uses the ComputerName of the row currently
-    ''' loaded in this object, which is "" on a new row.
+    ''' This overload has no computer name argument. It uses the name of this machine, taken when
+    ''' the instance was created.
     ''' </summary>
     Public Function GetDouble(ByVal szBranchName As String, ByVal szKeyName As String, ByVal dblDefault As Double) As Double
 
-        If OpenRecordByComputerNameBranchNameKeyName(ComputerName, szBranchName, szKeyName).Result = IMethodResult.MethodResultStatus.OK Then
+        If OpenRecordByComputerNameBranchNameKeyName(mComputerRegistryComputerName, szBranchName, szKeyName).Result = IMethodResult.MethodResultStatus.OK Then
             Return CDbl(KeyValue)
         Else
             Return dblDefault

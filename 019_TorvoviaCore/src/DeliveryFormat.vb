@@ -316,7 +316,7 @@ Partial Public Class DeliveryFormat
             Dim result As New OutputSubscription(mSysArgs, mDbTransaction)
 
             ' CInt(ID) is 0 for an unsaved record. A new query runs on every access.
-            Return result.ListAsOutputSubscriptionsByDeliveryFormatId(CInt(ID), CreatedDateTime)
+            Return result.ListAsOutputSubscriptionsByDeliveryFormatId(CInt(ID), DateTime.Now)
 
         End Get
 

@@ -1035,7 +1035,7 @@ Partial Public Class DeliveryMethod
 	End Function
 
 	Public Function ListAsDeliveryMethods() As List(Of DeliveryMethod)
-		Return ListAsDeliveryMethods(Nothing)
+		Return ListAsDeliveryMethods(New FilterArguments)
 	End Function
 
 	Private Function ListAsDeliveryMethods(ByVal filterArgs As IFilterArguments) As List(Of DeliveryMethod)

@@ -342,7 +342,7 @@ Public Class DeliveryMethodMode
                     Return (New MethodResult(IMethodResult.MethodResultStatus.Success))
                 End If
                 Try
-                    Dim cmd As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
+                    Using cmd As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
                     Dim rowsAffected As Integer = Data.ExecuteNonQuery(mSysArgs, mDbTransaction, cmd)
                     ' The UPDATE matches on both key and ConcurTimeStamp, so zero rows means the
                     ' row changed or vanished since it was read. ReOpenRequired tells the caller
@@ -368,6 +368,7 @@ Public Class DeliveryMethodMode
                     Me.OldId = Me.ID
                     mbIsNew = False
                     oResult.Result = IMethodResult.MethodResultStatus.Success
+                    End Using
 
                 Catch excp As Exception
                     oResult = New MethodResult("Error Saving Delivery Method Mode", excp)
@@ -566,7 +567,7 @@ Public Class DeliveryMethodMode
                         If broadCastEvents Then Me.Broadcast(eAction, value)
                         Return (New MethodResult(IMethodResult.MethodResultStatus.Success))
                     Catch ex As Exception
-                        ' A SqlException with this error code is reported through the foreign-key
+                        ' A SqlException with this error number is reported through the foreign-key
                         ' constraint message. Every other failure falls through to the generic
                         ' error result returned below.
                         If TypeOf ex Is SqlClient.SqlException AndAlso (CType(ex, SqlClient.SqlException)).Number = 547 Then

@@ -235,7 +235,7 @@ Partial Public Class DeliveryStatus
 
 			businessObject = New OutputSubscription(mSysArgs, mDbTransaction)
 
-			Return businessObject.ListAsOutputSubscriptionsByDeliveryStatusId(Me.ID, CreatedDateTime)
+			Return businessObject.ListAsOutputSubscriptionsByDeliveryStatusId(Me.ID, DateTime.Now)
 		End Get
 	End Property
 
@@ -957,7 +957,7 @@ Partial Public Class DeliveryStatus
 				selectSQL = "SELECT " & _
 							" [Core].[DeliveryStatus].DeliveryStatusId As [ID], [Core].[DeliveryStatus].DeliveryStatusCode AS [Code]" & _
 							" FROM [Core].[DeliveryStatus]"
-				sOrderBySql = " ORDER BY ." & "[Core].[DeliveryStatus].DeliveryStatusCode" & " ASC"
+				sOrderBySql = " ORDER BY " & "[Core].[DeliveryStatus].DeliveryStatusCode" & " ASC"
 			Case Else
 				Throw New SystemException("filterArgs.OptionalStringArgument not supported.")
 		End Select

@@ -168,10 +168,10 @@ Partial Public Class ErrorLog
             End If
 
             With mAppUser
-                If Not (.ID Is Nothing And Not IsDBNull(AppUserId.Value)) AndAlso CInt(.ID) = AppUserId.Value Then
+                If .ID IsNot Nothing AndAlso AppUserId.HasValue AndAlso CInt(.ID) = AppUserId.Value Then
                     'OK to display
                 Else
-                    If AppUserId = -1 Then
+                    If AppUserId.GetValueOrDefault(-1) = -1 Then
                         .AddNew()
                     Else
                         Dim result As IMethodResult = .OpenRecord(AppUserId)
@@ -590,7 +590,7 @@ Partial Public Class ErrorLog
         'Purpose: To add the parameters to the received db command object
         'Assumes: Insert and update command has been initialised
         'Effects: adds parameter values to command object
-        MyDb.AddInParameter(MyDbCommand, "ErrorTime", DbType.Date, ErrorTime)
+        MyDb.AddInParameter(MyDbCommand, "ErrorTime", DbType.DateTime, ErrorTime)
 
         If AppUserId Is Nothing OrElse IsDBNull(AppUserId) Then
             MyDb.AddInParameter(MyDbCommand, "AppUserId", DbType.Int32, DBNull.Value)

@@ -288,12 +288,12 @@ Partial Public Class FilterSQLDataType
 #Region "Related Lists"
 
   ''' <summary>
-  ''' Each read runs a new query, passing ID and CreatedDateTime to the child lookup. Cache the
+  ''' Each read runs a new query, passing ID and the current time to the child lookup. Cache the
   ''' result if it is used more than once.
   ''' </summary>
   Public ReadOnly Property StatisticBaseFilters As List(Of StatisticBaseFilter) 'Parent Entity Relationship
     Get
-      Return New StatisticBaseFilter(mSysArgs, mDbTransaction).ListAsStatisticBaseFiltersByFilterSQLDataTypeId(ID, CreatedDateTime)
+      Return New StatisticBaseFilter(mSysArgs, mDbTransaction).ListAsStatisticBaseFiltersByFilterSQLDataTypeId(ID, Date.Now)
     End Get
   End Property
 

@@ -55,8 +55,11 @@ Partial Public Class PackrunSummaryYTDSub
             Dim palletsDt = New Pallet(mSysArgs).FetchTippedPalletDisplay(palletsFilter, False)
             ' Distinct pallet numbers are counted within each packrun and then summed, so a pallet
             ' tipped into two runs counts twice.
-            totalPallets += palletsDt.AsEnumerable.Select(Function(s) s.Item("Pallet Number")).Distinct.Count
-            totalKilos += palletsDt.AsEnumerable.Sum(Function(s) s.NzDec("NetWeight"))
+            Dim runPallets As Decimal = palletsDt.AsEnumerable.Select(Function(s) s.Item("Pallet Number")).Distinct.Count
+            Dim runKilos As Decimal = palletsDt.AsEnumerable.Sum(Function(s) s.NzDec("NetWeight"))
+            ' A packrun without tipped pallets adds its own tipped quantity and in-weight instead.
+            totalPallets += If(runPallets > 0, runPallets, _packrun.TippedQuantity)
+            totalKilos += If(runKilos > 0, runKilos, _packrun.Inweight)
         Next
 
         lblYtdComment.Text = String.Format("YTD includes data for product packed prior to {0}", earliestYtdDate.ToShortDateString)
@@ -65,8 +68,8 @@ Partial Public Class PackrunSummaryYTDSub
         ' then use them for the summary totals.
         ' This situation could happen when a scan grade on the pallet has been changed from one grade to another after the originally tipped grade
         If totalPallets > 0 Then
-            ' When tipped pallets are found, the bin count becomes the number of distinct pallets,
-            ' replacing the packrun tipped quantities.
+            ' When tipped pallets are found, each packrun's distinct pallet count replaces its
+            ' tipped quantity in the bin count.
             totalBins = totalPallets
         End If
         If totalKilos > 0 Then

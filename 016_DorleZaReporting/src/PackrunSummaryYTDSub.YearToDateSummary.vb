@@ -131,7 +131,7 @@ Partial Public Class PackrunSummaryYTDSub
         If class1Rows.Count > 0 AndAlso packedKg > 0 Then
             ' Class trays per bin are the summed TCEs divided by bins received, so 440 trays over
             ' 40 bins shows 11.0.
-            lblYtdClass1Tces.Text = Format(class1Rows.Sum(Function(y) CInt(y("TCEs"))) / packedKg, "#0.0")
+            lblYtdClass1Tces.Text = Format(class1Rows.Sum(Function(y) y.NzDec("TCEs")) / packedKg, "#0.0")
         Else
             lblYtdClass1Tces.Text = 0
         End If
@@ -139,7 +139,7 @@ Partial Public Class PackrunSummaryYTDSub
         Dim class2Rows As EnumerableRowCollection(Of DataRow) = _ytdData.AsEnumerable.Where(Function(x) x("Tag") = "2")
 
         If class2Rows.Count > 0 AndAlso packedKg > 0 Then
-            lblYtdClass2Tces.Text = Format(class2Rows.Sum(Function(y) CInt(y("TCEs"))) / packedKg, "#0.0")
+            lblYtdClass2Tces.Text = Format(class2Rows.Sum(Function(y) y.NzDec("TCEs")) / packedKg, "#0.0")
         Else
             lblYtdClass2Tces.Text = 0
         End If
@@ -272,20 +272,16 @@ Partial Public Class PackrunSummaryYTDSub
     ''' <summary>
     ''' Adds up tray equivalents, splitting rows by FillByWeight. Fill-by-weight rows are converted
     ''' from kilograms, so 1,200 kg at a 4 kg product weight gives 300 trays. Other rows use their
-    ''' ProductTCEs. A zero product weight makes the Decimal division throw.
+    ''' ProductTCEs. Each packrun's weight is divided by that packrun's own product weight. A zero
+    ''' product weight makes the Decimal division throw.
     ''' </summary>
     Private Function CalculateTces(groupRows As EnumerableRowCollection(Of DataRow)) As Decimal
         Dim tces As Decimal
-        Dim avocadoPackoutWeight As Decimal
         Dim Packrunid As Integer = GetCurrentColumnValue("PackrunId")
         For Each g2 In groupRows.GroupBy(Function(x) CBool(x("FillByWeight")))
             Dim g2Table = g2.CopyToDataTable
-            Dim totalWt = g2.Sum(Function(x) x.NzDec("PackedWeight"))
             If g2(0)("FillByWeight") Then
-                ' The product weight comes from the first row's PackrunId and is applied to the
-                ' whole group, even if the group spans several packruns.
-                avocadoPackoutWeight = ReportHelper.GetDalvatroPackoutProductWeight(mSysArgs, g2(0)("PackrunId"))
-                tces += totalWt / avocadoPackoutWeight
+                tces += g2.GroupBy(Function(x) x("PackrunId")).Sum(Function(pr) pr.Sum(Function(x) x.NzDec("PackedWeight")) / ReportHelper.GetDalvatroPackoutProductWeight(mSysArgs, pr.Key))
             Else
                 tces += g2.Sum(Function(x) x.NzDec("ProductTCEs"))
             End If

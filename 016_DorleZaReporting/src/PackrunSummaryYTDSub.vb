@@ -89,12 +89,12 @@ Partial Public Class PackrunSummaryYTDSub
         For Each grp As IGrouping(Of Object, DataRow) In currentYTD.GroupBy(Function(x) x("FillByWeight"))
             If CBool(grp(0)("FillByWeight")) = True Then
 
-                ' The packout product weight comes from the current row's PackrunId, and that
-                ' one value divides the weight of every weight-filled row in the group.
                 _rejectTrays = ReportHelper.GetDalvatroPackoutProductWeight(mSysArgs, GetCurrentColumnValue("PackrunId"))
 
                 Dim currentWeight = (From x In grp Select x.NzDec("PackedWeight")).Sum()
-                Dim tces = currentWeight / _rejectTrays
+                ' Each packrun's weight is divided by that packrun's own packout product weight.
+                Dim tces = (From pr In grp.GroupBy(Function(x) x("PackrunId"))
+                            Select (From x In pr Select x.NzDec("PackedWeight")).Sum() / ReportHelper.GetDalvatroPackoutProductWeight(mSysArgs, pr.Key)).Sum()
 
                 tmpTces += tces
                 tmpKgs += currentWeight

@@ -107,7 +107,7 @@ Partial Public Class RunPackoutReportEvtaLia
                 If CType(GetCurrentColumnValue("IsWaste"), Boolean) = True Then
                     XrTableCell7.ForeColor = Color.White
                     XrTableCell1.ForeColor = Color.White
-                    XrTableCell8.Text = Format((From dr In dt Where dr("GradeCode") = currentGrade AndAlso Not IsDBNull(dr("IsWaste")) AndAlso CBool(dr("IsWaste"))).Sum(Function(y) CType(y("PackedWeight"), Integer)), "#,0.00")
+                    XrTableCell8.Text = Format((From dr In dt Where dr("GradeCode") = currentGrade AndAlso Not IsDBNull(dr("IsWaste")) AndAlso CBool(dr("IsWaste"))).Sum(Function(y) y.NzDec("PackedWeight")), "#,0.00")
 
                 Else
                     XrTableCell7.ForeColor = Color.Black 'The Default from Designer
@@ -201,7 +201,7 @@ Partial Public Class RunPackoutReportEvtaLia
 
                     If CType(GetCurrentColumnValue("IsWaste"), Boolean) = True Then
                         Dim tableFiltered = From dr In dt Where dr("GradeCode") = GetCurrentColumnValue("GradeCode")
-                        lblUnitTotal.Text = Format(tableFiltered.Sum(Function(y) CType(y("PackedWeight"), Integer)), "#,0.00")
+                        lblUnitTotal.Text = Format(tableFiltered.Sum(Function(y) y.NzDec("PackedWeight")), "#,0.00")
                     Else
                         Dim tableFiltered = From dr In dt Where dr("GradeCode") = GetCurrentColumnValue("GradeCode")
                         lblUnitTotal.Text = Format(tableFiltered.Sum(Function(y) CType(y("TCEs"), Integer)), "#,0.00")
@@ -268,12 +268,12 @@ Partial Public Class RunPackoutReportEvtaLia
         ' with GroupHeader4.
         If CType(GetCurrentColumnValue("IsWaste"), Boolean) = True Then
             XrTableCell2.ForeColor = Color.White
-            data = From x In DirectCast(DataSource, DataTable) Where x("isWaste") = True
-            XrTableCell29.Text = Format(data.Sum(Function(x) CInt(x("PackedWeight"))), "#,0.00")
+            data = From x In DirectCast(DataSource, DataTable) Where Not IsDBNull(x("isWaste")) AndAlso CBool(x("isWaste"))
+            XrTableCell29.Text = Format(data.Sum(Function(x) x.NzDec("PackedWeight")), "#,0.00")
         Else
             XrTableCell2.ForeColor = Color.Black
-            data = From x In DirectCast(DataSource, DataTable) Where x("isWaste") = False
-            XrTableCell29.Text = Format(data.Sum(Function(x) CInt(x("TCEs"))), "#,0.00")
+            data = From x In DirectCast(DataSource, DataTable) Where IsDBNull(x("isWaste")) OrElse Not CBool(x("isWaste"))
+            XrTableCell29.Text = Format(data.Sum(Function(x) x.NzDec("TCEs")), "#,0.00")
         End If
     End Sub
 

@@ -78,7 +78,9 @@ Partial Public Class ObneTiaConsignmentNote
         ReportHelper.SetLabelText(Me, lblTotalPallets.Name, total.ToString)
 
         ' Nothing as the source binds these cells to the report's own data source.
+        XrTableCell45.DataBindings.Clear()
         XrTableCell45.DataBindings.Add("Text", Nothing, "BrandDescription")
+        XrTableCell30.DataBindings.Clear()
         XrTableCell30.DataBindings.Add("Text", Nothing, "Instructions")
         ' The barcode is the current row's OrderNumber with an "FF" prefix, so order 1234 encodes
         ' "FF1234".
@@ -154,10 +156,10 @@ Partial Public Class ObneTiaConsignmentNote
         Dim Address5 As String = String.Empty
         Dim builder As New System.Text.StringBuilder
 
-        ' When set, GardeLinAddress is split on carriage return only. With CRLF text, each later
-        ' line keeps its leading line feed. Lines after the fifth are ignored.
+        ' When set, GardeLinAddress is split on carriage return, with or without a following line
+        ' feed. Lines after the fifth are ignored.
         If Not System.String.IsNullOrEmpty(Me.GetCurrentColumnValue("GardeLinAddress")) Then
-            Dim addressDelimitedArray As String() = CStr(Me.GetCurrentColumnValue("GardeLinAddress")).Split(Chr(13))
+            Dim addressDelimitedArray As String() = CStr(Me.GetCurrentColumnValue("GardeLinAddress")).Split(New String() {vbCrLf, vbCr}, StringSplitOptions.None)
 
             If addressDelimitedArray.Count >= 1 Then
                 Address1 = addressDelimitedArray(0)
@@ -215,6 +217,8 @@ Partial Public Class ObneTiaConsignmentNote
         Dim Address2 As String = String.Empty
         Dim Address3 As String = String.Empty
         Dim builder As New System.Text.StringBuilder
+
+        XrTableCell16.DataBindings.Clear()
 
         ' A ReportAddress of "-1" or empty means the source facility fields and description are
         ' used instead of the report address and marketer description.

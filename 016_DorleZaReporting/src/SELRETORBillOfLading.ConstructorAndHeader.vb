@@ -156,7 +156,7 @@ Partial Public Class SELRETORBillOfLading
         End If
 
         'hide the notes field if it is blank
-        If Me.GetCurrentColumnValue("BillofLadingComments") = "" Then
+        If Convert.ToString(Me.GetCurrentColumnValue("BillofLadingComments")) = "" Then
             lblNotes.Visible = False
         End If
     End Sub

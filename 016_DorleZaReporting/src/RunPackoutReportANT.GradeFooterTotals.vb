@@ -196,15 +196,14 @@ Partial Public Class RunPackoutReportANT
                         Dim mmCount = row.NzStr("MMCount")
                         Dim mmCountMin = row.NzInt("MMCountMin")
                         Dim mmCountMax = row.NzInt("MMCountMax")
-                        Dim averageMMCount As Integer
+                        Dim averageMMCount As Decimal
                         ' A zero maximum means the size has a single count, so the minimum is used
                         ' as it is.
                         If mmCountMax = 0 Then
                             averageMMCount = mmCountMin
                         Else
-                            ' The result is assigned to an Integer, so half values round to even.
-                            ' For example, 30 and 33 give 31.5, which becomes 32, while 30 and 31
-                            ' give 30.5, which becomes 30.
+                            ' The result keeps its fraction. For example, 30 and 33 give 31.5,
+                            ' and 30 and 31 give 30.5.
                             averageMMCount = (mmCountMin + mmCountMax) / 2
                         End If
 
@@ -262,7 +261,7 @@ Partial Public Class RunPackoutReportANT
 
     Private Sub ReportFooter_BeforePrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) _
         Handles ReportFooter.BeforePrint
-        Dim comments As String = GetCurrentColumnValue("PackoutReportComments")
+        Dim comments As String = Convert.ToString(GetCurrentColumnValue("PackoutReportComments"))
 
         lblPackoutReportComments.Text = comments
 

@@ -263,10 +263,11 @@ Public Class RunPackoutReportANTCombined
         If CBool(GetCurrentColumnValue("FillByWeight")) Then
             _rejectTrays = ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, CInt(GetCurrentColumnValue("PackrunId")))
             Dim totalRejectWeight As Decimal = (From x As DataRow In matchingRows Select RadExtensions.NzDec(x, "PackedWeight")).Sum()
-            ' For weight-filled products, TCEs are kilograms divided by the per-tray weight, so 90
-            ' kg at 15 kg per tray gives 6.00. The value stays in _rejectTrays and is later
-            ' printed in the report footer note.
-            _rejectTces = totalRejectWeight / _rejectTrays
+            ' For weight-filled products, TCEs are each packrun's kilograms divided by that
+            ' packrun's per-tray weight, so 90 kg at 15 kg per tray gives 6.00. The current row's
+            ' value stays in _rejectTrays and is later printed in the report footer note.
+            _rejectTces = matchingRows.GroupBy(Function(x) RadExtensions.NzInt(x, "PackrunId")).
+                Sum(Function(pg) pg.Sum(Function(x) RadExtensions.NzDec(x, "PackedWeight")) / ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, pg.Key))
 
             lblTCEsdetail.Text = Format(_rejectTces, "#,0.00")
             lblKgsDetail.Text = Format(totalRejectWeight, "#,0.00")
@@ -362,7 +363,8 @@ Public Class RunPackoutReportANTCombined
             If CBool(itms.data(0)("FillByWeight")) Then
                 _rejectTrays = ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, CInt(GetCurrentColumnValue("PackrunId")))
                 Dim kgTotal As Decimal = (From x As DataRow In itms.Data Select RadExtensions.NzDec(x, "PackedWeight")).Sum()
-                Dim tceGroupTotal As Decimal = kgTotal / _rejectTrays
+                Dim tceGroupTotal As Decimal = itms.Data.GroupBy(Function(x) RadExtensions.NzInt(x, "PackrunId")).
+                    Sum(Function(pg) pg.Sum(Function(x) RadExtensions.NzDec(x, "PackedWeight")) / ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, pg.Key))
 
                 tceTotal += tceGroupTotal
                 kgsTotal += kgTotal
@@ -417,7 +419,6 @@ Public Class RunPackoutReportANTCombined
 
         Dim totalTces As Decimal = 0.0
         Dim totalKgs As Decimal = 0.0
-        Dim totalRejectWeight As Decimal = 0.0
 
         ' The marketable totals come from the running sums built in GroupFooter2. Reject totals
         ' are computed here directly.
@@ -429,8 +430,9 @@ Public Class RunPackoutReportANTCombined
                 Dim totalWeight As Decimal = (From x As DataRow In itms.Data Select RadExtensions.NzDec(x, "PackedWeight")).Sum()
 
                 If CBool(itms.data(0)("FillByWeight")) Then
-                    totalRejectWeight = ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, CInt(GetCurrentColumnValue("PackrunId")))
-                    totalTces += totalWeight / totalRejectWeight
+                    ' Each packrun's kilograms are divided by that packrun's own tray weight.
+                    totalTces += itms.Data.GroupBy(Function(x) RadExtensions.NzInt(x, "PackrunId")).
+                        Sum(Function(pg) pg.Sum(Function(x) RadExtensions.NzDec(x, "PackedWeight")) / ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, pg.Key))
                 Else
                     totalTces += (From x As DataRow In itms.Data Select RadExtensions.NzDec(x, "ProductTCEs")).Sum()
                 End If
@@ -533,6 +535,7 @@ Public Class RunPackoutReportANTCombined
 
         ' Get the supplier, variety, start date, end date
         Dim source As EnumerableRowCollection(Of DataRow) = DirectCast(DataSource, DataTable).AsEnumerable()
+        If Not source.Any() Then Exit Sub
         ' Any field with more than one distinct value prints as "Mixed" instead of a single value.
         If (From x As DataRow In source Select x("SupplierCode")).Distinct().Count > 1 Then
             lblSupplier.Text = "Mixed supplier"

@@ -235,7 +235,7 @@ Partial Public Class RunPackoutReportASP
     End Sub
 
     Private Sub ReportFooter_BeforePrint(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles ReportFooter.BeforePrint
-        Dim comments As String = CStr(Me.GetCurrentColumnValue("PackoutReportComments"))
+        Dim comments As String = Convert.ToString(Me.GetCurrentColumnValue("PackoutReportComments"))
         Me.lblPackoutReportComments.Text = comments
     End Sub
 

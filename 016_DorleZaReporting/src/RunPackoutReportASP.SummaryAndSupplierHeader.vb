@@ -156,6 +156,8 @@ Partial Public Class RunPackoutReportASP
         If CBool(GetCurrentColumnValue("IsWaste")) Then
             ' This cell is recoloured white instead of cleared.
             XrTableCell2.ForeColor = Color.White
+        Else
+            XrTableCell2.ForeColor = Color.Empty
         End If
     End Sub
 

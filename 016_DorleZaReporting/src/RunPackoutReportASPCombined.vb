@@ -120,11 +120,12 @@ Public Class RunPackoutReportASPCombined
                 filterArgs.PackrunTypeIds("=") = (From r As Integer In {1, 4} Select CInt(r)).ToList
         End Select
 
-        ' Latest run start, moved to end of day. Max throws on an empty sequence, so the caller's
-        ' table must have at least one row.
-        _ytdStartDate = (From x As DataRow In CType(DataSource, DataTable) Select CType(x("StartDateTime"), Date).EndOfDay).Max
-        ' Ordered by Tag. CopyToDataTable throws when the filter returns no rows.
-        _packoutReportDt = (From x As DataRow In (New vw_RunPackoutSummaryReportASP(_sysArgs, Nothing).ListAsDataTable(filterArgs)).AsEnumerable Select x Order By x("Tag")).CopyToDataTable
+        ' Latest run start, moved to end of day. An empty caller's table gives the default date.
+        _ytdStartDate = (From x As DataRow In CType(DataSource, DataTable) Select CType(x("StartDateTime"), Date).EndOfDay).DefaultIfEmpty.Max
+        ' Ordered by Tag. When the filter returns no rows, the table keeps the view's columns.
+        Dim summaryDt As DataTable = New vw_RunPackoutSummaryReportASP(_sysArgs, Nothing).ListAsDataTable(filterArgs)
+        Dim summaryRows = (From x As DataRow In summaryDt.AsEnumerable Select x Order By x("Tag")).ToList
+        _packoutReportDt = If(summaryRows.Count > 0, summaryRows.CopyToDataTable, summaryDt.Clone)
         _batchCodes = (From row In _packoutReportDt.AsEnumerable Select row.NzStr("BatchCode")).Distinct.ToList
 
         'Calculate the Tipped Weight for the current packrun
@@ -132,13 +133,13 @@ Public Class RunPackoutReportASPCombined
         Select Case reportMode
             Case CombinedPackoutReportFactory.ReportMode.Final
                 ' Final mode sums PackedWeight over non-regrade rows only. Original uses one
-                ' TotalPackedWeight per packrun, rounded by CInt; for example, 1200.6 becomes
-                ' 1201.
+                ' TotalPackedWeight per packrun, kept as a decimal; for example, 1200.6 stays
+                ' 1200.6.
                 tippedWeight = (From row In _packoutReportDt.AsEnumerable Where Not CBool(row("IsRegrade")) Select row.NzDec("PackedWeight")).Sum
             Case Else
                 If _packoutReportDt.Rows.Count > 0 Then
                     Dim grp = From x As DataRow In _packoutReportDt.AsEnumerable Group By g = x("PackrunId") Into Group
-                    tippedWeight = (From x In grp Select CInt(x.Group.First.Item("TotalPackedWeight"))).Sum
+                    tippedWeight = (From x In grp Select CDec(x.Group.First.Item("TotalPackedWeight"))).Sum
                 End If
         End Select
 
@@ -256,7 +257,9 @@ Public Class RunPackoutReportASPCombined
             _rejectTrays = Reporting.ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, CType(GetCurrentColumnValue("PackrunId"), Integer))
 
             Dim rejectKgs As Decimal = (From x As DataRow In dtBySizeAndPackType Select x.NzDec("PackedWeight")).Sum
-            _rejectTces = rejectKgs / _rejectTrays
+            ' Each packrun's kilograms are divided by that packrun's own tray weight.
+            _rejectTces = dtBySizeAndPackType.GroupBy(Function(x) x.NzInt("PackrunId")).
+                Sum(Function(pg) pg.Sum(Function(x) x.NzDec("PackedWeight")) / Reporting.ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, pg.Key))
             lblTCEsdetail.Text = Format(_rejectTces, "#,0.00")
             lblKgsDetail.Text = Format(rejectKgs, "#,0.00")
         Else
@@ -317,9 +320,9 @@ Public Class RunPackoutReportASPCombined
                     Dim count As String = dr.NzStr("MMCount")
                     Dim countMin As Integer = dr.NzInt("MMCountMin")
                     Dim countMax As Integer = dr.NzInt("MMCountMax")
-                    Dim productCount As Integer
-                    ' A MMCountMax of 0 means a single count. Otherwise the midpoint is assigned
-                    ' to an Integer, so 70 and 75 give 72.5, which rounds half to even to 72.
+                    Dim productCount As Decimal
+                    ' A MMCountMax of 0 means a single count. Otherwise the midpoint keeps its
+                    ' fraction, so 70 and 75 give 72.5.
                     If countMax = 0 Then
                         productCount = countMin
                     Else
@@ -404,7 +407,6 @@ Public Class RunPackoutReportASPCombined
 
         Dim totalTces As Decimal = 0
         Dim totalKgs As Decimal = 0
-        Dim rejectTrays As Decimal = 0
 
         If marketable Then
             ' Marketable totals come from the grade footers already printed.
@@ -416,8 +418,9 @@ Public Class RunPackoutReportASPCombined
             For Each rejectGroup In dtByMarketable.GroupBy(Function(x As DataRow) CBool(x("FillByWeight")))
                 Dim totalKgRejects As Decimal = (From row In rejectGroup Select row.NzDec("PackedWeight")).Sum
                 If CBool(rejectGroup(0).Item("FillByWeight")) Then
-                    rejectTrays = Reporting.ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, CType(GetCurrentColumnValue("PackrunId"), Integer))
-                    totalTces += totalKgRejects / rejectTrays
+                    ' Each packrun's kilograms are divided by that packrun's own tray weight.
+                    totalTces += rejectGroup.GroupBy(Function(x) x.NzInt("PackrunId")).
+                        Sum(Function(pg) pg.Sum(Function(x) x.NzDec("PackedWeight")) / Reporting.ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, pg.Key))
                 Else
                     totalTces += (From row As DataRow In rejectGroup Select row.NzDec("ProductTCEs")).Sum
                 End If
@@ -517,6 +520,7 @@ Public Class RunPackoutReportASPCombined
         txtGrowerNote.Text = _growerNote
 
         With CType(DataSource, DataTable).AsEnumerable()
+            If Not .Any() Then Exit Sub
             'Set Supplier
             If .Select(Function(x) x("SupplierCode")).Distinct.Count > 1 Then
                 lblSupplier.Text = "Mixed supplier"

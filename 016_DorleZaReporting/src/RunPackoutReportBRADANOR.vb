@@ -330,14 +330,14 @@ Partial Public Class RunPackoutReportBRADANOR
                 Dim sizeMax = newRow.NzInt("MMCountMax")
 
 
-                Dim averageMMCountBySize As Integer
+                Dim averageMMCountBySize As Decimal
 
                 If sizeMax = 0 Then
                     averageMMCountBySize = sizeMin
                 Else
-                    ' Integer / gives a Double and CInt rounds half to even, so a 60-61 size
-                    ' becomes 60 and a 61-62 size becomes 62.
-                    averageMMCountBySize = CInt((sizeMin + sizeMax) / 2)
+                    ' The midpoint keeps its fraction, so a 60-61 size gives 60.5 and a 61-62
+                    ' size gives 61.5.
+                    averageMMCountBySize = (sizeMin + sizeMax) / 2
                 End If
 
                 Dim PercentOfGrade As Decimal = newRow.NzDec("PackedWeight") / units
@@ -353,7 +353,7 @@ Partial Public Class RunPackoutReportBRADANOR
     End Sub
 
     Private Sub ReportFooter_BeforePrint(sender As Object, e As System.Drawing.Printing.PrintEventArgs) Handles ReportFooter.BeforePrint
-        Dim reportComment As String = GetCurrentColumnValue("PackoutReportComments")
+        Dim reportComment As String = Convert.ToString(GetCurrentColumnValue("PackoutReportComments"))
         Me.lblPackoutReportComments.Text = reportComment
     End Sub
     Private Sub GroupFooter4_BeforePrint(sender As Object, e As System.Drawing.Printing.PrintEventArgs) Handles GroupFooter4.BeforePrint

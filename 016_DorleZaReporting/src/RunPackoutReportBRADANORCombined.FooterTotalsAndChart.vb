@@ -95,14 +95,13 @@ Partial Public Class RunPackoutReportBRADANORCombined
                 Dim mmCount As String = dr.NzStr("MMCount")
                 Dim mmCountMin As Integer = dr.NzInt("MMCountMin")
                 Dim mmCountMax As Integer = dr.NzInt("MMCountMax")
-                Dim averageMmCount As Integer
+                Dim averageMmCount As Decimal
                 If mmCountMax = 0 Then
                     averageMmCount = mmCountMin
                 Else
-                    ' A range uses the midpoint of its min and max, and CInt rounds halves to
-                    ' even, so 20 to 25 gives 22. A zero max means a single count, so the min is
-                    ' used alone.
-                    averageMmCount = CInt((mmCountMin + mmCountMax) / 2)
+                    ' A range uses the midpoint of its min and max, fraction kept, so 20 to 25
+                    ' gives 22.5. A zero max means a single count, so the min is used alone.
+                    averageMmCount = (mmCountMin + mmCountMax) / 2
                 End If
                 Dim average As Decimal
                 ' Each row's share of the grade's packed weight is its weighting, and the shares

@@ -120,7 +120,7 @@ Partial Public Class RunPackoutReportBRADANORCombined
             If _packoutReportDt.Rows.Count > 0 Then
                 ' Each packrun's TotalPackedWeight is read from its first row only, so a run's
                 ' total counts once however many grade and size rows it has.
-                reportTippedWeight = _packoutReportDt.AsEnumerable.GroupBy(Function(x) x("PackrunId")).Sum(Function(g) CInt(g.First()("TotalPackedWeight")))
+                reportTippedWeight = _packoutReportDt.AsEnumerable.GroupBy(Function(x) x("PackrunId")).Sum(Function(g) CDec(g.First()("TotalPackedWeight")))
             End If
         End If
 
@@ -144,10 +144,13 @@ Partial Public Class RunPackoutReportBRADANORCombined
 
         Dim db = CType(_sysArgs, SystemArguments).Db
         Dim units As Integer
-        ' -1 marks that no tipped row was read, because the query threw or returned nothing. The
-        ' Units and Crates columns are then never added, and the crates label is blanked below.
+        ' -1 marks that no tipped row was read, because there was no packout run to query or the
+        ' query returned nothing. The Units and Crates columns are then never added, and the
+        ' crates label is blanked below. A failing query is passed on to the caller.
         Dim crates As Integer = -1
         Try
+            ' With no packout run the id list is empty, and "IN ()" is not valid SQL.
+            If Not packrunIds.Any() Then Exit Try
             Dim objDbCommand As DbCommand = db.GetSqlStringCommand(sqlQuery)
             Dim tippedDt As DataTable
             tippedDt = Data.ExecuteDataTable(_sysArgs, Nothing, objDbCommand)
@@ -177,6 +180,7 @@ Partial Public Class RunPackoutReportBRADANORCombined
                 _packoutReportDt.Columns.Add(newColumn)
             End If
         Catch ex As Exception
+            Throw
         End Try
 
         If crates = -1 Then

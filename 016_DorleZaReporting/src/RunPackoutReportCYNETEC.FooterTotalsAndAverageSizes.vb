@@ -51,7 +51,7 @@ Partial Public Class RunPackoutReportCYNETEC
 
     Private Sub ReportFooter_BeforePrint(sender As Object, e As PrintEventArgs) Handles ReportFooter.BeforePrint
 
-        Dim currentComments As String = GetCurrentColumnValue("PackoutReportComments")
+        Dim currentComments As String = Convert.ToString(GetCurrentColumnValue("PackoutReportComments"))
 
         Me.lblPackoutReportComments.Text = currentComments
 

@@ -247,7 +247,7 @@ Partial Public Class RunPackoutReportDalvaTroDorviVia
 
     Private Sub ReportFooter_BeforePrint(sender As System.Object, e As System.Drawing.Printing.PrintEventArgs) Handles ReportFooter.BeforePrint
 
-        Dim comments As String = CStr(GetCurrentColumnValue("PackoutReportComments"))
+        Dim comments As String = Convert.ToString(GetCurrentColumnValue("PackoutReportComments"))
         Me.lblPackoutReportComments.Text = comments
 
     End Sub

@@ -195,6 +195,8 @@ Partial Public Class RunPackoutReportDalvaTroDorviVia
     Private Sub XrTableCell2_BeforePrint(sender As Object, e As PrintEventArgs) Handles XrTableCell2.BeforePrint
         If CBool(GetCurrentColumnValue("IsWaste")) Then
             XrTableCell2.ForeColor = Color.White
+        Else
+            XrTableCell2.ForeColor = Color.Empty
         End If
     End Sub
 

@@ -68,7 +68,7 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
 
                     If cell Is row.cells(0) Then
                         cell.Borders = cell.Borders Or DevExpress.XtraPrinting.BorderSide.Left
-                    ElseIf cell Is tableDetail.Rows.LastRow.Cells.Item(row.cells.Count - 1) Then
+                    ElseIf cell Is row.cells(row.cells.Count - 1) Then
                         cell.Borders = cell.Borders Or DevExpress.XtraPrinting.BorderSide.Right
                     End If
                 Next
@@ -188,7 +188,7 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
         lblPercentOfTotalTotal.Text = String.Format("{0:0.00%}", avgPercent)
 
         If CBool(Me.GetCurrentColumnValue("Marketable")) Then
-            Dim mmcount As Integer
+            Dim mmcount As Decimal
             Dim mmcountMin As Integer
             Dim mmcountMax As Integer
             Dim avg As Decimal
@@ -202,8 +202,8 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
                 If mmcountMax = 0 Then
                     mmcount = mmcountMin
                 Else
-                    ' CInt rounds half to even, so 61 and 64 give 62.5, which becomes 62.
-                    mmcount = CInt((mmcountMin + mmcountMax) / 2)
+                    ' The midpoint keeps its fraction, so 61 and 64 give 62.5.
+                    mmcount = (mmcountMin + mmcountMax) / 2
                 End If
                 Dim perc As Decimal = 0
 

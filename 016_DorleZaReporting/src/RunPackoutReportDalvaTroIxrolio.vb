@@ -138,7 +138,7 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
         Dim tippedQuery As String = "SELECT SUM([Bins]) AS Units,SUM([TippedWeight]) AS TippedWeight, SUM([Crates]) AS Crates FROM [vw_RunPackoutTipped] Where PackrunId = @PackrunId"
         ' Db is reached by casting to SystemArguments, and this cast sits outside the Try.
         With CType(_sysArgs, SystemArguments).Db
-            ' If the query fails, the Units and Crates columns are never added.
+            ' If the query fails, the error is passed on to the caller.
             Try
                 Dim sqlCmd = .GetSqlStringCommand(tippedQuery)
                 .AddInParameter(sqlCmd, "PackrunId", DbType.Int32, _packrunIds(0))
@@ -168,7 +168,7 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
                     _packoutReportDt.Columns.Add(tippedWeightCol)
                 End If
             Catch ex As Exception
-
+                Throw
             End Try
         End With
 

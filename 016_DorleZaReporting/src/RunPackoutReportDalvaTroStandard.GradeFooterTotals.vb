@@ -66,7 +66,7 @@ Partial Public Class RunPackoutReportDalvaTroStandard
                     cell.Borders = DevExpress.XtraPrinting.BorderSide.None
                     If cell Is row.cells(0) Then
                         cell.Borders = cell.Borders Or DevExpress.XtraPrinting.BorderSide.Left
-                    ElseIf cell Is Me.tableDetail.Rows.LastRow.Cells.Item(row.cells.Count - 1) Then
+                    ElseIf cell Is row.cells(row.cells.Count - 1) Then
                         cell.Borders = cell.Borders Or DevExpress.XtraPrinting.BorderSide.Right
                     End If
                 Next
@@ -164,15 +164,14 @@ Partial Public Class RunPackoutReportDalvaTroStandard
                 Dim mmCount As String = row.NzStr("MMCount")
                 Dim minCount As Integer = row.NzInt("MMCountMin")
                 Dim maxCount As Integer = row.NzInt("MMCountMax")
-                Dim avgCount As Integer
+                Dim avgCount As Decimal
                 Dim percent As Decimal = 0.0D
 
                 ' A zero maximum means the row has a single count rather than a range.
                 If maxCount = 0 Then
                     avgCount = minCount
                 Else
-                    ' The Double midpoint is narrowed to Integer with banker's rounding. For
-                    ' example, 71 and 74 give 72.5, stored as 72.
+                    ' The midpoint keeps its fraction. For example, 71 and 74 give 72.5.
                     avgCount = (minCount + maxCount) / 2
                 End If
 
@@ -221,7 +220,7 @@ Partial Public Class RunPackoutReportDalvaTroStandard
     End Sub
 
     Private Sub ReportFooter_BeforePrint(sender As Object, e As System.Drawing.Printing.PrintEventArgs) Handles ReportFooter.BeforePrint
-        Dim packoutReportComments As String = CStr(Me.GetCurrentColumnValue("PackoutReportComments"))
+        Dim packoutReportComments As String = Convert.ToString(Me.GetCurrentColumnValue("PackoutReportComments"))
         lblPackoutReportComments.Text = packoutReportComments
     End Sub
 

@@ -144,6 +144,8 @@ Partial Public Class RunPackoutReportDalvaTroStandard
    Private Sub XrTableCell2_BeforePrint(sender As Object, e As System.Drawing.Printing.PrintEventArgs) Handles XrTableCell2.BeforePrint
       If CBool(GetCurrentColumnValue("IsWaste")) Then
          XrTableCell2.ForeColor = Color.White ' will need to be updated if the white background bar was removed.
+      Else
+         XrTableCell2.ForeColor = Color.Empty
       End If
    End Sub
 

@@ -132,10 +132,11 @@ Public Class RunPackoutReportDalvaTroStandardCombined
         End Select
 
         ' Now use this information to load the packout report
-        Me._ytdStartDate = DirectCast(Me.DataSource, DataTable).AsEnumerable().Select(Function(x) CDate(x("StartDateTime")).EndOfDay()).Max()
+        Me._ytdStartDate = DirectCast(Me.DataSource, DataTable).AsEnumerable().Select(Function(x) CDate(x("StartDateTime")).EndOfDay()).DefaultIfEmpty().Max()
 
-        ' Rows are ordered by Tag. CopyToDataTable throws when the filter returns no rows.
-        Me._packoutReportDt = New vw_RunPackoutSummaryReport(_sysArgs, Nothing).ListAsDataTable(filters).AsEnumerable().OrderBy(Function(x) x("Tag")).CopyToDataTable()
+        ' Rows are ordered by Tag. When the filter returns no rows, the table keeps the view's
+        ' columns with no rows.
+        Me._packoutReportDt = New vw_RunPackoutSummaryReport(_sysArgs, Nothing).ListAsDataTable(filters).AsEnumerable().OrderBy(Function(x) x("Tag")).CopyToDataTableElseClone()
 
         ' Distinct batch codes, passed to the YTD summary subreport.
         _batchCodes = _packoutReportDt.AsEnumerable().Select(Function(row) row.NzStr("BatchCode")).Distinct().ToList()
@@ -406,7 +407,9 @@ Public Class RunPackoutReportDalvaTroStandardCombined
                     If CBool(pekrowgroup(0)("FillByWeight")) Then
                         _rejectTrays = ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, GetCurrentColumnValue("PackrunId"))
                         Dim rweight As Decimal = pekrowgroup.Sum(Function(x) x.NzDec("PackedWeight"))
-                        Dim rTce = rweight / _rejectTrays
+                        ' Each packrun's kilograms are divided by that packrun's own tray weight.
+                        Dim rTce = pekrowgroup.GroupBy(Function(x) x.NzInt("PackrunId")).
+                            Sum(Function(pg) pg.Sum(Function(x) x.NzDec("PackedWeight")) / ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, pg.Key))
                         TCEs += rTce
                         KGs2 += rweight
                         ' The marketable totals are only ever added to here, never reset, and
@@ -473,7 +476,6 @@ Public Class RunPackoutReportDalvaTroStandardCombined
         End If
         Dim totalKgs As Decimal = 0
         Dim totalTCEs As Decimal = 0
-        Dim avgGrade As Decimal = 0
 
         If marketable Then
 
@@ -486,10 +488,10 @@ Public Class RunPackoutReportDalvaTroStandardCombined
             For Each item In rowsmarkret.GroupBy(Function(x) CBool(x("FillByWeight")))
                 Dim weight = item.Sum(Function(x) x.NzDec("PackedWeight"))
                 If CBool(item(0)("FillByWeight")) Then
-                    ' Kg per tray for the current packrun, used to convert weighed rejects to
-                    ' TCEs.
-                    avgGrade = ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, GetCurrentColumnValue("PackrunId"))
-                    totalTCEs += weight / avgGrade
+                    ' Each packrun's weighed rejects are converted to TCEs with that packrun's
+                    ' own kg per tray.
+                    totalTCEs += item.GroupBy(Function(x) x.NzInt("PackrunId")).
+                        Sum(Function(pg) pg.Sum(Function(x) x.NzDec("PackedWeight")) / ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, pg.Key))
                 Else
                     totalTCEs += item.Sum(Function(x) x.NzDec("ProductTCEs"))
                 End If
@@ -607,8 +609,9 @@ Public Class RunPackoutReportDalvaTroStandardCombined
 
         ' Get Suppliers On The Report
         Dim report As EnumerableRowCollection(Of DataRow) = DirectCast(Me.DataSource, DataTable).AsEnumerable
+        If Not report.Any() Then Exit Sub
 
-        ' More than one distinct value prints "Mixed". An empty DataSource makes First throw.
+        ' More than one distinct value prints "Mixed".
         If report.Select(Function(x) x("SupplierCode")).Distinct().Count() > 1 Then
             Me.lblSupplier.Text = "Mixed supplier"
         Else

@@ -272,7 +272,7 @@ Public Class RunPackoutReportDalvaTroVelralin
     End Sub
 
     Private Sub ReportFooter_BeforePrint_1(sender As Object, e As PrintEventArgs) Handles ReportFooter.BeforePrint
-        Dim commentText As String = GetCurrentColumnValue("PackoutReportComments")
+        Dim commentText As String = Convert.ToString(GetCurrentColumnValue("PackoutReportComments"))
         lblPackoutReportComments.Text = commentText
 
     End Sub

@@ -192,13 +192,12 @@ Partial Public Class RunPackoutReportEVRETO
 				Dim mmSize As String = RadExtensions.NzStr(grdRow, "MMCount")
 				Dim minSize As Integer = RadExtensions.NzInt(grdRow, "MMCountMin")
 				Dim maxSize As Integer = RadExtensions.NzInt(grdRow, "MMCountMax")
-				Dim total As Integer = 0
+				Dim total As Decimal = 0
 				If maxSize = 0 Then
 					total = minSize
 				Else
-					' CInt rounds halves to even, e.g. min 20 and max 25 give 22.5, which
-					' becomes 22.
-					total = CInt((minSize + maxSize) / 2)
+					' The midpoint keeps its fraction, e.g. min 20 and max 25 give 22.5.
+					total = (minSize + maxSize) / 2
 				End If
 				Dim size As Decimal = total
 				Dim gradePercent As Decimal = 0
@@ -245,7 +244,7 @@ Partial Public Class RunPackoutReportEVRETO
 
 	'' report footer
 	Private Sub ReportFooter_BeforePrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles ReportFooter.BeforePrint
-		Dim comments As String = CStr(GetCurrentColumnValue("PackoutReportComments"))
+		Dim comments As String = Convert.ToString(GetCurrentColumnValue("PackoutReportComments"))
 		lblPackoutReportComments.Text = comments
 	End Sub
 

@@ -174,16 +174,18 @@ Partial Public Class RunPackoutReportEVRETOCombined
 
         Dim db As Microsoft.Practices.EnterpriseLibrary.Data.Database
         Dim result As Integer
-        ' crates stays -1 only when the totals query fails or returns no row. That value blanks
-        ' the crates label further down.
+        ' crates stays -1 only when there is no supplier produce run to query or the totals query
+        ' returns no row. That value blanks the crates label further down.
         Dim tippedTotals As DataTable, crates As Integer = -1
 
 
         db = DirectCast(_sysArgs, SystemArguments).Db
 
-        ' Any failure here is swallowed, so the report still loads without the Units and Crates
+        ' A failing query is passed on to the caller instead of leaving out the Units and Crates
         ' columns.
         Try
+            ' With no supplier produce run the id list is empty, and "IN ()" is not valid SQL.
+            If Not packrunsTipped.Any() Then Exit Try
             Dim cmd = db.GetSqlStringCommand(packrunsTippedQuery)
             tippedTotals = Data.ExecuteDataTable(_sysArgs, Nothing, cmd)
 
@@ -215,7 +217,7 @@ Partial Public Class RunPackoutReportEVRETOCombined
                 _packoutReportDt.Columns.Add(cratesCol)
             End If
         Catch ex As Exception
-
+            Throw
         End Try
 
         If crates = -1 Then

@@ -97,15 +97,15 @@ Public Class RunPackoutReportEVRETONewCombined
                 filterArg.PackrunTypeIds("=") = New List(Of Integer) From {1, 4} 'Normal and Regrade
         End Select
 
-        ' This is the latest run start, moved to the end of its day. Max throws on a table with no
-        ' rows.
+        ' This is the latest run start, moved to the end of its day. A table with no rows gives the
+        ' default date.
         _ytdStartDate = DirectCast(DataSource, DataTable).
             AsEnumerable.
-            Select(Function(x) CDate(x("StartDateTime")).EndOfDay()).Max
+            Select(Function(x) CDate(x("StartDateTime")).EndOfDay()).DefaultIfEmpty.Max
 
-        ' CopyToDataTable throws when the view returns no rows.
+        ' When the view returns no rows, the table keeps the view's columns with no rows.
         _packoutReportDt = (New vw_RunPackoutSummaryReport(_sysArgs).ListAsDataTable(filterArg)).
-                AsEnumerable.OrderBy(Function(x) x("Tag")).CopyToDataTable()
+                AsEnumerable.OrderBy(Function(x) x("Tag")).CopyToDataTableElseClone()
         _batchCodes = _packoutReportDt.AsEnumerable().Select(Function(row As DataRow) row.NzStr("BatchCode")).Distinct.ToList
 
         Dim totalTipped As Decimal
@@ -115,10 +115,10 @@ Public Class RunPackoutReportEVRETONewCombined
                 Select(Function(row As DataRow) row.NzDec("PackedWeight")).
                 Sum
         ElseIf _packoutReportDt.Rows.Count > 0 Then
-            ' In Original mode, TotalPackedWeight is taken from the first row of each packrun. CInt
-            ' rounds it to a whole number.
+            ' In Original mode, TotalPackedWeight is taken from the first row of each packrun. CDec
+            ' keeps its fractional part.
             totalTipped = _packoutReportDt.AsEnumerable.GroupBy(Function(x) x("PackrunId")).
-                Sum(Function(g) CInt(g.First()("TotalPackedWeight")))
+                Sum(Function(g) CDec(g.First()("TotalPackedWeight")))
         End If
 
         Dim tippedColumn As New DataColumn("TippedWeight", GetType(Decimal))
@@ -285,13 +285,13 @@ Public Class RunPackoutReportEVRETONewCombined
                 Dim mmCount As String = r1.NzStr("MMCount")
                 Dim mmCountMin As Integer = r1.NzInt("MMCountMin")
                 Dim mmCountMax As Integer = r1.NzInt("MMCountMax")
-                Dim averageSize As Integer
+                Dim averageSize As Decimal
                 If mmCountMax = 0 Then
                     averageSize = mmCountMin
                 Else
-                    ' The midpoint of the size range is rounded by CInt, half to even: 30 and 35
-                    ' give 32.5, which becomes 32. A max of 0 means a single size.
-                    averageSize = CInt((mmCountMin + mmCountMax) / 2)
+                    ' The midpoint of the size range keeps its fraction: 30 and 35 give 32.5. A
+                    ' max of 0 means a single size.
+                    averageSize = (mmCountMin + mmCountMax) / 2
                 End If
                 Dim percentofgrade1 As Decimal = 0
                 If sumKgs <> 0 Then
@@ -464,7 +464,8 @@ Public Class RunPackoutReportEVRETONewCombined
     Private Sub PageHeader_BeforePrint(sender As Object, e As System.Drawing.Printing.PrintEventArgs) Handles PageHeader.BeforePrint
         txtGrowerNote.Text = _growerNote
         With DirectCast(DataSource, DataTable).AsEnumerable()
-            ' More than one supplier code shows "Mixed supplier". First throws on an empty table.
+            If Not .Any() Then Exit Sub
+            ' More than one supplier code shows "Mixed supplier".
             If .Select(Function(x) x("SupplierCode")).Distinct.Count > 1 Then
                 lblSupplier.Text = "Mixed supplier"
             Else

@@ -112,7 +112,7 @@ Partial Public Class RunPackoutReportFenmeBex
 
 
     Private Sub ReportFooter_BeforePrint(sender As Object, e As Printing.PrintEventArgs) Handles ReportFooter.BeforePrint
-        Dim lsComment As String = CType(Me.GetCurrentColumnValue("PackoutReportComments"), String)
+        Dim lsComment As String = Convert.ToString(Me.GetCurrentColumnValue("PackoutReportComments"))
         lblPackoutReportComments.Text = lsComment
     End Sub
 

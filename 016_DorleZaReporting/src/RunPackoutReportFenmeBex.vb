@@ -153,7 +153,7 @@ Partial Public Class RunPackoutReportFenmeBex
 
                 Dim dbCmd = .GetSqlStringCommand(sql)
                 ' Only the first packrun id is queried, even when several runs are loaded. With an
-                ' empty list, the exception is caught below and Units and Crates are not added.
+                ' empty list, the exception is passed on to the caller.
                 .AddInParameter(dbCmd, "PackrunId", DbType.Int32, _packrunIds.First)
                 Dim tippedDt = Torvovia.Core.Data.ExecuteDataTable(_sysArgs, Nothing, dbCmd)
                 If tippedDt.Rows.Count > 0 Then
@@ -186,7 +186,7 @@ Partial Public Class RunPackoutReportFenmeBex
                 End If
 
             Catch ex As Exception
-
+                Throw
             End Try
 
         End With
@@ -220,7 +220,7 @@ Partial Public Class RunPackoutReportFenmeBex
 
         Dim sizeCodeFirst, sizeCodeLast As String
         Dim GradeOrChildMarketableWeight As Decimal
-        Dim totalMarketableWeight As Integer
+        Dim totalMarketableWeight As Decimal
         Dim gradePercentage As Decimal = 0
         Dim totalPercentage As Decimal = 0
 
@@ -244,9 +244,8 @@ Partial Public Class RunPackoutReportFenmeBex
                               And row.Field(Of Boolean)("Marketable") = True _
                               And row.Field(Of Boolean)("IsRegrade") = True
 
-        ' CInt rounds each weight to a whole number using banker's rounding, so 12.5 becomes 12
-        ' and 13.5 becomes 14.
-        totalMarketableWeight = (From dr As DataRow In allGradeRegradesDt Select CInt(dr("PackedWeight"))).Sum()
+        ' Each weight is summed as a decimal, so fractions are kept and a null weight counts as 0.
+        totalMarketableWeight = (From dr As DataRow In allGradeRegradesDt Select dr.NzDec("PackedWeight")).Sum()
 
         Dim rowOfMarketableSize = From row As DataRow In dt
                               Where row.Field(Of String)("GradeCode") = GradeCode _

@@ -327,12 +327,11 @@ Public Class RunPackoutReportANTCombined
                 Dim countString As String = RadExtensions.NzStr(dr, "MMCount")
                 Dim minCount As Integer = RadExtensions.NzInt(dr, "MMCountMin")
                 Dim maxCount As Integer = RadExtensions.NzInt(dr, "MMCountMax")
-                Dim count As Integer
+                Dim count As Decimal
 
                 ' The size is the midpoint of MMCountMin and MMCountMax, or just the minimum when
-                ' no maximum is set. Assigning to an Integer rounds the midpoint, so 60 and 65
-                ' give 62.5, which becomes 62.
-                If maxCount = 0 Then count = minCount Else count = (minCount + maxCount) / 2.0
+                ' no maximum is set, so 60 and 65 give 62.5.
+                If maxCount = 0 Then count = minCount Else count = (minCount + maxCount) / 2D
                 Dim weight As Decimal = 0
 
                 If groupPackedWeight Then

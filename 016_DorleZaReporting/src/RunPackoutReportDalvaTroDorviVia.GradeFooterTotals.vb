@@ -184,14 +184,13 @@ Partial Public Class RunPackoutReportDalvaTroDorviVia
                         Dim monoMMCount As String = NzStr(r, "MMCount")
                         Dim minMMCount As Integer = NzInt(r, "MMCountMin")
                         Dim maxMMCount As Integer = NzInt(r, "MMCountMax")
-                        Dim averageStemCount As Integer
+                        Dim averageStemCount As Decimal
                         ' A zero maximum marks a single size, so the minimum is used on its own.
                         If maxMMCount = 0 Then
                             averageStemCount = minMMCount
                         Else
-                            ' The division yields a Double that VB rounds to even when assigned to
-                            ' Integer, so sizes 30 and 33 give 32 but 30 and 31 give 30.
-                            averageStemCount = (minMMCount + maxMMCount) / 2
+                            ' The midpoint is kept as a decimal, so sizes 30 and 31 give 30.5.
+                            averageStemCount = (minMMCount + maxMMCount) / 2D
                         End If
 
                         Dim percentageOfGrade = 0D

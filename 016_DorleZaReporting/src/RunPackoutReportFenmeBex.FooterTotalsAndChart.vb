@@ -83,15 +83,14 @@ Partial Public Class RunPackoutReportFenmeBex
                 Dim liLow = dr.NzInt("MMCountMin")
                 Dim liHigh = dr.NzInt("MMCountMax")
 
-                Dim currentMMCount As Integer
+                Dim currentMMCount As Decimal
                 ' A zero MMCountMax means the size is a single count rather than a range, so the
                 ' minimum is used on its own.
                 If liHigh = 0 Then
                     currentMMCount = liLow
                 Else
-                    ' The midpoint is rounded to a whole count. For example, 70 and 75 give 72.5,
-                    ' which is stored as 72 because VB rounds halves to even.
-                    currentMMCount = (liLow + liHigh) / 2
+                    ' The midpoint is kept as a decimal. For example, 70 and 75 give 72.5.
+                    currentMMCount = (liLow + liHigh) / 2D
                 End If
 
                 ' Each row counts in proportion to its share of the grade's packed weight. For

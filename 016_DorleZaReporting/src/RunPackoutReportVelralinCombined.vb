@@ -185,6 +185,7 @@ Partial Public Class RunPackoutReportVelralinCombined
         txtGrowerNote.Text = _growerNote
 
         Dim r As EnumerableRowCollection(Of DataRow) = DirectCast(Me.DataSource, DataTable).AsEnumerable
+        If Not r.Any() Then Exit Sub
 
         'If we only have one supplier just print the supplier code, otherwise print "mixed suppliers"
         If (From x In r Select x("SupplierCode")).Distinct.Count > 1 Then

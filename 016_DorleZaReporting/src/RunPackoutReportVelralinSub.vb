@@ -183,14 +183,13 @@ Public Class RunPackoutReportVelralinSub
                         mmcount = myDataRow.NzStr("MMCount")
                         mmcountmin = myDataRow.NzInt("MMCountMin")
                         mmcountmax = myDataRow.NzInt("MMCountMax")
-                        Dim avg As Integer
+                        Dim avg As Decimal
                         ' The size count is the midpoint of MMCountMin and MMCountMax, or just the
-                        ' minimum when no maximum is set. Assigning to Integer rounds half to
-                        ' even, so 70 and 75 give 72.
+                        ' minimum when no maximum is set, so 70 and 75 give 72.5.
                         If mmcountmax = 0 Then
                             avg = mmcountmin
                         Else
-                            avg = (mmcountmin + mmcountmax) / 2
+                            avg = (mmcountmin + mmcountmax) / 2D
                         End If
                         Dim averageFruitSize As Decimal = 0
                         If marketableWeight <> 0 Then

@@ -195,7 +195,11 @@ Public Class MobileOrderingHelper
                         If ol.SyncGuid <> Nothing AndAlso ol.SyncGuid <> Guid.Empty Then
                             Dim orderLineId As Integer = IsOrderLineProcessed(ol.SyncGuid)
                             If orderLineId > 0 Then
-                                .OpenRecord(orderLineId)
+                                mResult = .OpenRecord(orderLineId)
+                                If Not mResult.IsSuccessful Then
+                                    ol.AppendValidationErrors(mResult)
+                                    Continue For
+                                End If
                             Else
                                 syncResultId = SaveSyncResult(MobileEntityType.MobileEntityTypeIndex.OrderLine, ol.SyncGuid, ol.Id)
                             End If
@@ -282,7 +286,10 @@ Public Class MobileOrderingHelper
 
             'now update despatches
             For Each g In orderLines.GroupBy(Function(ol) ol.OrderId)
-                UpdateDespatches(g.Key, g.ToList)
+                mResult = UpdateDespatches(g.Key, g.ToList)
+                If Not mResult.IsSuccessful Then
+                    Return mResult
+                End If
             Next
         Catch ex As Exception
             Return New Torvovia.Core.MethodResult(ex)

@@ -694,7 +694,7 @@ Public MustInherit Class BaseDapperBusinessObject(Of TKey, TModel As BaseDapperE
             End Try
 
             If BroadcastEvents Then
-                Me.Broadcast(IObjectEvents.zalbeRexAction.ssItemDeleted, Me.Model.Id)
+                Me.Broadcast(IObjectEvents.zalbeRexAction.ssItemDeleted, id)
             End If
 
         Catch ex As Global.System.Data.SqlClient.SqlException

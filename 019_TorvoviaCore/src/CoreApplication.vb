@@ -1635,7 +1635,7 @@ Partial Public Class CoreApplication
             For Each ldapUser As AppUser In MyAppUsers
                 appUserGroups = GetLDAPGroups(ldapUser.LogonName)
                 dtAppUserGroup = .ListAsDataTableByAppUserId(CInt(ldapUser.ID))
-                dtAppUserGroup.Columns.Add(New DataColumn("delete") With {.DefaultValue = True})
+                dtAppUserGroup.Columns.Add(New DataColumn("delete", GetType(Boolean)) With {.DefaultValue = True})
                 For Each ldapGroup As GroupPrincipal In appUserGroups
                     ' Directory groups with no app group carrying the same LdapSamAccountName are
                     ' ignored.

@@ -30,6 +30,9 @@ Partial Public Class HostedServiceTests
         Assert.Equal(CInt(bins.ID), pallet.PalletTypeId)
         Assert.False(_host.Service.UpdatePalletType(number, "NOTYPE", errMsg))
         Assert.NotEmpty(errMsg)
+        errMsg = ""
+        Assert.False(_host.Service.UpdatePalletType("999999999", "B1", errMsg))
+        Assert.NotEmpty(errMsg)
     End Sub
 
     <Fact>

@@ -650,19 +650,27 @@ Public Class ServiceJobsTests
 #Region "Mobile ordering"
 
     <Fact>
-    Public Sub TheTabletFetchesFacilitiesAndCustomersAndCreatesAnOrder()
+    Public Sub TheTabletFetchesFacilitiesAndCustomersAndCreatesAnOrderWithItsLine()
         Dim facilityId As Integer = _f.FacilityId()
         Dim customerId = _f.Insert("Customer", "CustomerCode, CustomerDescription, Blocked, EnableMobileOrders", "M1", "Mobile Customer", False, True)
         Assert.Contains(_service.FetchMobileFacilities(Nothing), Function(m) m.Id = facilityId AndAlso m.FacilityCode = "PH1")
         Assert.Contains(_service.FetchMobileCustomers(Nothing), Function(m) m.Id = customerId AndAlso m.CustomerCode = "M1")
 
+        ' A new order's line points to the order's client id (-1), as the tablet sends them.
+        Dim productId = _f.Insert("Product", "ProductCode, ProductDescription, FruitPerPack, Weight", "PRM1", "Tablet product one", 10, 4)
         Dim order As New MobileOrderModel With {.Id = -1, .CustomerId = customerId, .OrderDate = Today, .RequiredDate = Today.AddDays(2),
-            .PurchaseOrderNumber = "PO-7", .OrderLines = New List(Of MobileOrderLineModel)}
+            .PurchaseOrderNumber = "PO-7", .OrderLines = New List(Of MobileOrderLineModel) From {
+                New MobileOrderLineModel With {.Id = -1, .OrderId = -1, .ProductId = productId, .FacilityId = facilityId, .Quantity = 4, .Price = 1.5D}}}
         Dim created = _service.CreateOrders(New List(Of MobileOrderModel) From {order})
         Assert.True(created.Response.Result, created.Response.ErrorMessage)
         Dim made As MobileOrderModel = created.Data.Single()
         Assert.True(made.Id > 0, String.Join("; ", made.ValidationErrors))
         Assert.Equal("PO-7", CStr(_f.Sql("SELECT PONumber FROM dbo.[Order] WHERE OrderID = @p0 AND CustomerID = @p1", made.Id, customerId)))
+        ' The line is saved on the order's new id.
+        Dim madeLine As MobileOrderLineModel = made.OrderLines.Single()
+        Assert.Empty(made.ValidationErrors.Concat(madeLine.ValidationErrors))
+        Assert.True(madeLine.Id > 0 AndAlso madeLine.OrderId = made.Id, $"line {madeLine.Id} on order {madeLine.OrderId}")
+        Assert.Equal(1, CInt(_f.Sql("SELECT COUNT(*) FROM dbo.OrderLine WHERE OrderID = @p0", made.Id)))
         ' The tablet reads it back by its customer, order date, required date and status, and among the past week's.
         For Each fetched In {_service.FetchCustomerOrders("M1"), _service.FetchCustomerOrdersByOrderDate(Today), _service.FetchCustomerOrdersByRequiredDate(Today.AddDays(2)),
                              _service.FetchCustomerOrdersByStatus("Provisional"), _service.FetchCustomerOrdersForPastWeek(Nothing)}

@@ -101,6 +101,17 @@ Public Class OrderDocumentsTests
     End Sub
 
     <Fact>
+    Public Sub ADespatchWithoutPickTicketCommentsHasAPickTicketToTheShipTo()
+        Dim despatchId As Integer = Documents.CustomerDespatch(_sysArgs)
+        _db.Scalar("UPDATE [dbo].[Despatch] SET PickTicketComments = NULL WHERE DespatchID = @id", despatchId)
+        Dim pickTicket = ReportHelper.CreatePickTicketReport(_sysArgs, despatchId)
+        Using ms As New MemoryStream()
+            pickTicket.ExportToText(ms)
+            Assert.Contains("12 Market Road", Text.Encoding.UTF8.GetString(ms.ToArray()))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheExportDocumentsShowTheShipmentAndTheDeclarationItsMarket()
         Dim output = Printed(Function() OrderDocuments.ExportDocuments(_sysArgs, {_folder}))
         Assert.Contains(output, Function(l) Regex.IsMatch(l, "^G\d+, 0[.,]075, 9\d+$"))

@@ -32,12 +32,13 @@ Public Class PackoutReportTests
                                            "StartDateTime", "20261214", "EndDateTime", "20261214"})
         Dim produceId = insert("Produce", {"ProduceCode", "APL", "ProduceDescription", "Apples"})
         Dim varietyId = insert("Variety", {"ProduceId", produceId, "VarietyCode", "ROY", "VarietyDescription", "Royal Gala"})
-        For Each packed In {({"EXP", 1, "80", 3}), ({"JCE", 0, "J", 1})}
+        ' SML is a marketable grade whose packs weigh nothing.
+        For Each packed In {({"EXP", 1, "80", 3, 18.5D}), ({"JCE", 0, "J", 1, 18.5D}), ({"SML", 1, "120", 2, 0D})}
             Dim productId = insert("Product", {"ProductCode", CStr(packed(0)) & CStr(packed(2)), "GradeId", insert("Grade", {"GradeCode", packed(0), "GradeDescription", packed(0), "Marketable", packed(1)}),
                                                "ProductSizeId", insert("ProductSize", {"ProductSizeCode", packed(2)}), "ProduceId", produceId, "VarietyId", varietyId, "TCE", 1D})
             Dim jobId = insert("PackJob", {"PackrunID", packrunId, "ProductID", productId})
             For i As Integer = 1 To CInt(packed(3))
-                insert("Pack", {"ProductID", productId, "PackJobID", jobId, "PackStatusID", CInt(PackStatus.PackStatusIndex.Instore), "Weight", 18.5D})
+                insert("Pack", {"ProductID", productId, "PackJobID", jobId, "PackStatusID", CInt(PackStatus.PackStatusIndex.Instore), "Weight", packed(4)})
             Next
         Next
         Dim binId = insert("Pallet", {"PalletNumber", "7001", "PalletTypeId", insert("PalletType", {"PalletTypeCode", "BIN", "IsBinPalletType", 1}), "TippedPackrunId", packrunId})
@@ -51,9 +52,9 @@ Public Class PackoutReportTests
         report.LoadReport(CombinedPackoutReportFactory.ReportMode.Final)
 
         Dim rows = CType(DirectCast(report, DevExpress.XtraReports.UI.XtraReport).DataSource, DataTable).AsEnumerable().OrderBy(Function(r) r.NzStr("GradeCode")).ToList()
-        Assert.Equal({"EXP", "JCE"}, rows.Select(Function(r) r.NzStr("GradeCode")).ToArray())
-        Assert.Equal({3, 1}, rows.Select(Function(r) r.NzInt("PackedQuantity")).ToArray())
-        Assert.Equal({55.5D, 18.5D}, rows.Select(Function(r) r.NzDec("PackedWeight")).ToArray())
+        Assert.Equal({"EXP", "JCE", "SML"}, rows.Select(Function(r) r.NzStr("GradeCode")).ToArray())
+        Assert.Equal({3, 1, 2}, rows.Select(Function(r) r.NzInt("PackedQuantity")).ToArray())
+        Assert.Equal({55.5D, 18.5D, 0D}, rows.Select(Function(r) r.NzDec("PackedWeight")).ToArray())
         ' The run's weight in final mode is what it packed; Units are the bins tipped into it.
         Assert.All(rows, Sub(r)
                              Assert.Equal(74D, r.NzDec("TippedWeight"))

@@ -32,6 +32,10 @@ Public Class CoreDatabaseTests
         Dim admin As New AppUser(_app.SysArgs)
         admin.OpenRecordByAppUserLogon("admin")
         Assert.NotEqual(IMethodResult.MethodResultStatus.Success, New AppUser(_app.SysArgs).Login("admin", admin.Password).Result)
+        ' Through the application, a log-off leaves the next login free to succeed.
+        Assert.True(_app.Login("admin", "admin", False))
+        _app.LogOff()
+        Assert.True(_app.Login("admin", "admin", False))
     End Sub
 
     <Fact>

@@ -4,7 +4,7 @@ Imports Torvovia.Interfaces
 Imports Xunit
 
 ''' <summary>
-''' Rules of Torvovia.Core that need no database: filter arguments to SQL, ISO dates, check digits,
+''' Rules of Torvovia.Core that need no database: filter arguments to SQL and to LINQ, ISO dates, check digits,
 ''' field-name parsing and the connection-string encryption.
 ''' </summary>
 Public Class CoreRulesTests
@@ -48,7 +48,28 @@ Public Class CoreRulesTests
         Assert.Equal(New Date(2024, 12, 30), New ISODate(2025, 1, 1).ToDate())
         Assert.Equal(53, ISODate.ISOWeeksPerYear(2020))
         Assert.Equal(52, ISODate.ISOWeeksPerYear(2021))
+        ' 1 Jan 2021 is a Friday of ISO year 2020; 29 Dec 2025 is the Monday of week 1 of 2026, so 2025 has 52 weeks.
+        Assert.Equal(2020, ISODate.ToISOYear(New Date(2021, 1, 1)))
+        Dim monday As New ISODate(New Date(2025, 12, 29))
+        Assert.Equal(2026, monday.Year)
+        Assert.Equal(1, monday.Week)
+        Assert.Equal(52, ISODate.ISOWeeksPerYear(2025))
     End Sub
+
+    <Fact>
+    Public Sub ALinqSourceIsFilteredByItsFilterParameters()
+        ' As the pivot reports' LINQ source passes its table: typed rows as an IQueryable(Of Object).
+        Dim rows As IQueryable(Of Object) = New List(Of Row) From {New Row With {.Id = 1}, New Row With {.Id = 2}, New Row With {.Id = 3}}.AsQueryable()
+        Dim helper As New LinqFilterHelperV2()
+
+        Assert.Equal(3, helper.CreateFilteredLinqQueryUsingFilterParameters(rows, New List(Of IFilterParameter)).Cast(Of Row)().Count())
+        Dim filtered = helper.CreateFilteredLinqQueryUsingFilterParameters(rows, New List(Of IFilterParameter) From {New FilterParameter("Id", DbType.Int32, 2)})
+        Assert.Equal({2}, filtered.Cast(Of Row)().Select(Function(r) r.Id).ToArray())
+    End Sub
+
+    Public Class Row
+        Public Property Id As Integer
+    End Class
 
     <Fact>
     Public Sub Mod11CheckDigitIsAppendedAndVerified()

@@ -5808,7 +5808,7 @@ SELECT prn.[PackrunId], prn.[StartDateTime], prn.[EndDateTime], t.[TotalPackedQu
   pl.[PlantingCode], b.[BatchCode], sm.[SupplierModuleCode], s.[SupplierCode], s.[SupplierDescription], p.[FruitPerPack],
   g.[Marketable], g.[IsRegrade], ps.[MMCount], ps.[MMCountMax], ps.[MMCountMin], g.[IncludeInSizeProfile], v.[VarietyDescription],
   pd.[ProduceDescription], prn.[PackrunTypeID], pct.[PackrunChargeTypeDescription], prn.[PackrunChargeTypeId],
-  CAST(NULL AS NVARCHAR(100)) AS [MailingAddress1], CAST(NULL AS NVARCHAR(100)) AS [MailingAddress2], g.[IsWaste], e.[EntityName],
+  CAST('' AS NVARCHAR(100)) AS [MailingAddress1], CAST('' AS NVARCHAR(100)) AS [MailingAddress2], g.[IsWaste], e.[EntityName],
   g.[Tag], pg.[ProductGroupCode], pg.[ProductGroupDescription], prn.[Inweight], prn.[TippedQuantity],
   COUNT(pk.[PackID]) * p.[TCE] AS [TCEs], p.[TCE] AS [ProductTCEs], p.[ProductCode], p.[ProductDescription], prn.[HarvestDate],
   prn.[Comments], prn.[PlantingId], h.[FillByWeight], pl.[SeasonId], g.[ReportingCode], p.[HandlingUnitId], s.[SupplierId],

@@ -43,7 +43,7 @@ namespace DevExpress.XtraCharts
     }
     public class SeriesPointCollection : List<SeriesPoint> { public new void AddRange(IEnumerable<SeriesPoint> points) => base.AddRange(points); public void AddRange(SeriesPoint[] points) => base.AddRange(points); }
 
-    public class SeriesViewBase : ChartElement { public Color Color { get; set; } public object Colorizer { get; set; } }
+    public class SeriesViewBase : ChartElement, ISupportInitialize { public Color Color { get; set; } public object Colorizer { get; set; } public void BeginInit() { } public void EndInit() { } }
     public class BarSeriesView : SeriesViewBase { public double BarWidth { get; set; } = 0.6; public FillStyle2D FillStyle { get; } = new FillStyle2D(); }
     public class SideBySideBarSeriesView : BarSeriesView { }
     public class LineSeriesView : SeriesViewBase { }
@@ -53,8 +53,10 @@ namespace DevExpress.XtraCharts
     public class DoughnutSeriesView : PieSeriesView { }
 
     public class ResolveOverlappingOptions { public bool AllowHide { get; set; } = true; public bool AllowRotate { get; set; } = true; public bool AllowStagger { get; set; } = true; }
-    public class SeriesLabelBase : ChartElement
+    public class SeriesLabelBase : ChartElement, ISupportInitialize
     {
+        public void BeginInit() { }
+        public void EndInit() { }
         public Font Font { get; set; }
         public string TextPattern { get; set; } = "";
         public ResolveOverlappingMode ResolveOverlappingMode { get; set; }
@@ -67,8 +69,10 @@ namespace DevExpress.XtraCharts
     public class PointSeriesLabel : SeriesLabelBase { }
     public class PieSeriesLabel : SeriesLabelBase { public PieSeriesLabelPosition Position { get; set; } }
 
-    public class SeriesBase : ChartElement
+    public class SeriesBase : ChartElement, ISupportInitialize
     {
+        public void BeginInit() { }
+        public void EndInit() { }
         public string ArgumentDataMember { get; set; } = "";
         public string ColorDataMember { get; set; } = "";
         public ValueDataMemberCollection ValueDataMembers { get; } = new ValueDataMemberCollection();

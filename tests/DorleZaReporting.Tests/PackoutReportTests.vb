@@ -26,16 +26,18 @@ Public Class PackoutReportTests
                              Return CInt(sysArgs.Db.ExecuteScalar(cmd))
                          End Using
                      End Function
-        Dim supplierId = insert("Supplier", {"SupplierCode", "G1", "SupplierDescription", "Hillside Orchards"})
+        Dim supplierId = insert("Supplier", {"SupplierCode", "G1", "SupplierDescription", "Hillside Orchards",
+                                              "EntityId", insert("Entity", {"EntityCode", "G1", "EntityName", "Hillside Orchards Ltd"})})
         Dim plantingId = insert("Planting", {"SupplierModuleId", insert("SupplierModule", {"SupplierId", supplierId, "SupplierModuleCode", "B1"}), "PlantingCode", "P1"})
         Dim packrunId = insert("Packrun", {"PackrunCode", "R1", "PackrunTypeID", CInt(DorleZa.Interfaces.Enumerators.PackrunTypeIndex.Packout), "PlantingId", plantingId,
                                            "StartDateTime", "20261214", "EndDateTime", "20261214"})
         Dim produceId = insert("Produce", {"ProduceCode", "APL", "ProduceDescription", "Apples"})
         Dim varietyId = insert("Variety", {"ProduceId", produceId, "VarietyCode", "ROY", "VarietyDescription", "Royal Gala"})
+        Dim trayId = insert("HandlingUnit", {"HandlingUnitCode", "TRAY"})
         ' SML is a marketable grade whose packs weigh nothing.
         For Each packed In {({"EXP", 1, "80", 3, 18.5D}), ({"JCE", 0, "J", 1, 18.5D}), ({"SML", 1, "120", 2, 0D})}
             Dim productId = insert("Product", {"ProductCode", CStr(packed(0)) & CStr(packed(2)), "GradeId", insert("Grade", {"GradeCode", packed(0), "GradeDescription", packed(0), "Marketable", packed(1)}),
-                                               "ProductSizeId", insert("ProductSize", {"ProductSizeCode", packed(2)}), "ProduceId", produceId, "VarietyId", varietyId, "TCE", 1D})
+                                               "ProductSizeId", insert("ProductSize", {"ProductSizeCode", packed(2)}), "ProduceId", produceId, "VarietyId", varietyId, "TCE", 1D, "HandlingUnitId", trayId})
             Dim jobId = insert("PackJob", {"PackrunID", packrunId, "ProductID", productId})
             For i As Integer = 1 To CInt(packed(3))
                 insert("Pack", {"ProductID", productId, "PackJobID", jobId, "PackStatusID", CInt(PackStatus.PackStatusIndex.Instore), "Weight", packed(4)})
@@ -67,6 +69,14 @@ Public Class PackoutReportTests
             Dim text = System.Text.Encoding.UTF8.GetString(ms.ToArray())
             Assert.Contains("Hillside Orchards", text)
             Assert.Contains("Royal Gala", text)
+        End Using
+
+        ' The Velralin layout of the same run, whose season holds no standard packrun, still builds.
+        Dim velralin As New RunPackoutReportDalvaTroVelralin(sysArgs, New List(Of Integer) From {packrunId}, "Packout", Nothing)
+        velralin.CreateDocument()
+        Using ms As New MemoryStream()
+            velralin.ExportToText(ms)
+            Assert.Contains("Royal Gala", System.Text.Encoding.UTF8.GetString(ms.ToArray()))
         End Using
     End Sub
 

@@ -55,8 +55,11 @@ Partial Public Class PackrunSummaryYTDSub
             Dim palletsDt = New Pallet(mSysArgs).FetchTippedPalletDisplay(palletsFilter, False)
             ' Distinct pallet numbers are counted within each packrun and then summed, so a pallet
             ' tipped into two runs counts twice.
-            totalPallets += palletsDt.AsEnumerable.Select(Function(s) s.Item("Pallet Number")).Distinct.Count
-            totalKilos += palletsDt.AsEnumerable.Sum(Function(s) s.NzDec("NetWeight"))
+            Dim runPallets As Decimal = palletsDt.AsEnumerable.Select(Function(s) s.Item("Pallet Number")).Distinct.Count
+            Dim runKilos As Decimal = palletsDt.AsEnumerable.Sum(Function(s) s.NzDec("NetWeight"))
+            ' A packrun without tipped pallets adds its own tipped quantity and in-weight instead.
+            totalPallets += If(runPallets > 0, runPallets, _packrun.TippedQuantity)
+            totalKilos += If(runKilos > 0, runKilos, _packrun.Inweight)
         Next
 
         lblYtdComment.Text = String.Format("YTD includes data for product packed prior to {0}", earliestYtdDate.ToShortDateString)
@@ -65,8 +68,8 @@ Partial Public Class PackrunSummaryYTDSub
         ' then use them for the summary totals.
         ' This situation could happen when a scan grade on the pallet has been changed from one grade to another after the originally tipped grade
         If totalPallets > 0 Then
-            ' When tipped pallets are found, the bin count becomes the number of distinct pallets,
-            ' replacing the packrun tipped quantities.
+            ' When tipped pallets are found, each packrun's distinct pallet count replaces its
+            ' tipped quantity in the bin count.
             totalBins = totalPallets
         End If
         If totalKilos > 0 Then
@@ -119,9 +122,9 @@ Partial Public Class PackrunSummaryYTDSub
         If Class1DT.Count > 0 AndAlso totalBins > 0 Then
             ' The heading takes the grade description from the first class 1 row only.
             lblClass1.Text = String.Format("{0} Trays per Bin ", Class1DT.AsEnumerable.Select(Function(s) s.Item("GradeDescription")).First)
-            ' CInt rounds each row's TCEs to a whole number before summing. For example, 90 TCEs
+            ' Each row's TCEs are summed as decimals. For example, 90 TCEs
             ' over 30 bins shows 3.0.
-            lblClass1Tces.Text = Format(Class1DT.Sum(Function(y) CInt(y("TCEs"))) / totalBins, "#0.0")
+            lblClass1Tces.Text = Format(Class1DT.Sum(Function(y) y.NzDec("TCEs")) / totalBins, "#0.0")
         Else
             lblClass1Tces.Text = CStr(0)
         End If
@@ -130,7 +133,7 @@ Partial Public Class PackrunSummaryYTDSub
 
         If Class2DT.Count > 0 AndAlso totalBins > 0 Then
             lblClass2.Text = String.Format("{0} Trays per Bin ", Class2DT.AsEnumerable.Select(Function(s) s.Item("GradeDescription")).First)
-            lblClass2Tces.Text = Format(Class2DT.Sum(Function(y) CInt(y("TCEs"))) / totalBins, "#0.0")
+            lblClass2Tces.Text = Format(Class2DT.Sum(Function(y) y.NzDec("TCEs")) / totalBins, "#0.0")
         Else
             lblClass2Tces.Text = CStr(0)
         End If

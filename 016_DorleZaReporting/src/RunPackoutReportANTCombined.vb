@@ -122,10 +122,14 @@ Public Class RunPackoutReportANTCombined
         End Select
 
         ' gets the latest packrun date for the YTD
-        _ytdStartDate = (From x As DataRow In DirectCast(DataSource, DataTable) Select RadExtensions.EndOfDay(CDate(x("StartDateTime")))).Max()
+        If DirectCast(DataSource, DataTable).Rows.Count > 0 Then
+            _ytdStartDate = (From x As DataRow In DirectCast(DataSource, DataTable) Select RadExtensions.EndOfDay(CDate(x("StartDateTime")))).Max()
+        End If
 
         ' Set the packoutreport Datatable
-        _packoutReportDt = (From x As DataRow In New DorleZa.BusinessObjects.vw_RunPackoutSummaryReport(_sysArgs, Nothing).ListAsDataTable(filterArguments) Order By x("Tag")).CopyToDataTable()
+        Dim summaryDt As DataTable = New DorleZa.BusinessObjects.vw_RunPackoutSummaryReport(_sysArgs, Nothing).ListAsDataTable(filterArguments)
+        Dim orderedRows = From x As DataRow In summaryDt Order By x("Tag")
+        _packoutReportDt = If(orderedRows.Any(), orderedRows.CopyToDataTable(), summaryDt.Clone())
 
         _batchCodes = (From row As DataRow In _packoutReportDt Select RadExtensions.NzStr(row, "BatchCode")).Distinct().ToList()
 
@@ -137,8 +141,8 @@ Public Class RunPackoutReportANTCombined
             If _packoutReportDt.Rows.Count > 0 Then
                 Dim itms = From row In _packoutReportDt Group By pr = row("PackrunId") Into data = Group
                 ' TotalPackedWeight repeats on every row of a packrun, so it is taken once per
-                ' packrun. CInt rounds each value to a whole number before the sum.
-                tippedWeight = (From g In itms Select CInt(g.Data.First()("TotalPackedWeight"))).Sum()
+                ' packrun. Each value is summed as a decimal.
+                tippedWeight = (From g In itms Select CDec(g.Data.First()("TotalPackedWeight"))).Sum()
             End If
 
         End If
@@ -259,10 +263,11 @@ Public Class RunPackoutReportANTCombined
         If CBool(GetCurrentColumnValue("FillByWeight")) Then
             _rejectTrays = ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, CInt(GetCurrentColumnValue("PackrunId")))
             Dim totalRejectWeight As Decimal = (From x As DataRow In matchingRows Select RadExtensions.NzDec(x, "PackedWeight")).Sum()
-            ' For weight-filled products, TCEs are kilograms divided by the per-tray weight, so 90
-            ' kg at 15 kg per tray gives 6.00. The value stays in _rejectTrays and is later
-            ' printed in the report footer note.
-            _rejectTces = totalRejectWeight / _rejectTrays
+            ' For weight-filled products, TCEs are each packrun's kilograms divided by that
+            ' packrun's per-tray weight, so 90 kg at 15 kg per tray gives 6.00. The current row's
+            ' value stays in _rejectTrays and is later printed in the report footer note.
+            _rejectTces = matchingRows.GroupBy(Function(x) RadExtensions.NzInt(x, "PackrunId")).
+                Sum(Function(pg) pg.Sum(Function(x) RadExtensions.NzDec(x, "PackedWeight")) / ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, pg.Key))
 
             lblTCEsdetail.Text = Format(_rejectTces, "#,0.00")
             lblKgsDetail.Text = Format(totalRejectWeight, "#,0.00")
@@ -322,12 +327,11 @@ Public Class RunPackoutReportANTCombined
                 Dim countString As String = RadExtensions.NzStr(dr, "MMCount")
                 Dim minCount As Integer = RadExtensions.NzInt(dr, "MMCountMin")
                 Dim maxCount As Integer = RadExtensions.NzInt(dr, "MMCountMax")
-                Dim count As Integer
+                Dim count As Decimal
 
                 ' The size is the midpoint of MMCountMin and MMCountMax, or just the minimum when
-                ' no maximum is set. Assigning to an Integer rounds the midpoint, so 60 and 65
-                ' give 62.5, which becomes 62.
-                If maxCount = 0 Then count = minCount Else count = (minCount + maxCount) / 2.0
+                ' no maximum is set, so 60 and 65 give 62.5.
+                If maxCount = 0 Then count = minCount Else count = (minCount + maxCount) / 2D
                 Dim weight As Decimal = 0
 
                 If groupPackedWeight Then
@@ -358,7 +362,8 @@ Public Class RunPackoutReportANTCombined
             If CBool(itms.data(0)("FillByWeight")) Then
                 _rejectTrays = ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, CInt(GetCurrentColumnValue("PackrunId")))
                 Dim kgTotal As Decimal = (From x As DataRow In itms.Data Select RadExtensions.NzDec(x, "PackedWeight")).Sum()
-                Dim tceGroupTotal As Decimal = kgTotal / _rejectTrays
+                Dim tceGroupTotal As Decimal = itms.Data.GroupBy(Function(x) RadExtensions.NzInt(x, "PackrunId")).
+                    Sum(Function(pg) pg.Sum(Function(x) RadExtensions.NzDec(x, "PackedWeight")) / ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, pg.Key))
 
                 tceTotal += tceGroupTotal
                 kgsTotal += kgTotal
@@ -413,7 +418,6 @@ Public Class RunPackoutReportANTCombined
 
         Dim totalTces As Decimal = 0.0
         Dim totalKgs As Decimal = 0.0
-        Dim totalRejectWeight As Decimal = 0.0
 
         ' The marketable totals come from the running sums built in GroupFooter2. Reject totals
         ' are computed here directly.
@@ -425,8 +429,9 @@ Public Class RunPackoutReportANTCombined
                 Dim totalWeight As Decimal = (From x As DataRow In itms.Data Select RadExtensions.NzDec(x, "PackedWeight")).Sum()
 
                 If CBool(itms.data(0)("FillByWeight")) Then
-                    totalRejectWeight = ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, CInt(GetCurrentColumnValue("PackrunId")))
-                    totalTces += totalWeight / totalRejectWeight
+                    ' Each packrun's kilograms are divided by that packrun's own tray weight.
+                    totalTces += itms.Data.GroupBy(Function(x) RadExtensions.NzInt(x, "PackrunId")).
+                        Sum(Function(pg) pg.Sum(Function(x) RadExtensions.NzDec(x, "PackedWeight")) / ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, pg.Key))
                 Else
                     totalTces += (From x As DataRow In itms.Data Select RadExtensions.NzDec(x, "ProductTCEs")).Sum()
                 End If
@@ -529,6 +534,7 @@ Public Class RunPackoutReportANTCombined
 
         ' Get the supplier, variety, start date, end date
         Dim source As EnumerableRowCollection(Of DataRow) = DirectCast(DataSource, DataTable).AsEnumerable()
+        If Not source.Any() Then Exit Sub
         ' Any field with more than one distinct value prints as "Mixed" instead of a single value.
         If (From x As DataRow In source Select x("SupplierCode")).Distinct().Count > 1 Then
             lblSupplier.Text = "Mixed supplier"

@@ -66,7 +66,7 @@ Partial Public Class RunPackoutReportASP
                     ' DivideByZeroException.
                     totalTces += (fillTypeWeight / weight)
                 Else
-                    totalTces += filter.Sum(Function(x) x.NzDec("ProductTCEs"))
+                    totalTces += grp.Sum(Function(x) x.NzDec("ProductTCEs"))
                 End If
                 totalKgs += fillTypeWeight
             Next
@@ -156,6 +156,8 @@ Partial Public Class RunPackoutReportASP
         If CBool(GetCurrentColumnValue("IsWaste")) Then
             ' This cell is recoloured white instead of cleared.
             XrTableCell2.ForeColor = Color.White
+        Else
+            XrTableCell2.ForeColor = Color.Empty
         End If
     End Sub
 

@@ -20,6 +20,8 @@ Partial Public Class RunPackoutReportBRADANOR
     Private _packoutReportDt As DataTable = New DataTable
     Private _tippedReportDt As DataTable = New DataTable
     Private _rejectAnalysisReport As DataTable = New DataTable
+    Private _detailBorders As BorderSide
+    Private _detailCellBorders As New List(Of BorderSide)
 
 
     Public Sub New(sysArgs As ISystemArguments, packrunIds As List(Of Integer), reportTitle As String, Optional rejectAnalysisReport As DataTable = Nothing, Optional originalPackrunCode As String = "")
@@ -32,6 +34,10 @@ Partial Public Class RunPackoutReportBRADANOR
         _packrunIds = packrunIds
         lblTitle.Text = reportTitle
         _rejectAnalysisReport = rejectAnalysisReport
+        _detailBorders = tableDetail.Borders
+        For Each cell As XRTableCell In tableDetail.Rows.LastRow.Cells
+            _detailCellBorders.Add(cell.Borders)
+        Next
 
         SetOrganiationDetails()
         LoadReportData(originalPackrunCode)
@@ -147,6 +153,7 @@ Partial Public Class RunPackoutReportBRADANOR
             End If
         Catch ex As Exception
             'Handle data error
+            Throw
         End Try
 
         Dim dv As DataView = _packoutReportDt.DefaultView
@@ -206,6 +213,12 @@ Partial Public Class RunPackoutReportBRADANOR
                 ElseIf cell Is tableDetail.Rows.LastRow.Cells(cells.Count - 1) Then
                     cell.Borders = cell.Borders Or BorderSide.Right
                 End If
+            Next
+        Else
+            Me.tableDetail.Borders = _detailBorders
+            Dim cells As XRTableCellCollection = tableDetail.Rows.LastRow.Cells
+            For i As Integer = 0 To Math.Min(cells.Count, _detailCellBorders.Count) - 1
+                cells(i).Borders = _detailCellBorders(i)
             Next
         End If
 
@@ -317,14 +330,14 @@ Partial Public Class RunPackoutReportBRADANOR
                 Dim sizeMax = newRow.NzInt("MMCountMax")
 
 
-                Dim averageMMCountBySize As Integer
+                Dim averageMMCountBySize As Decimal
 
                 If sizeMax = 0 Then
                     averageMMCountBySize = sizeMin
                 Else
-                    ' Integer / gives a Double and CInt rounds half to even, so a 60-61 size
-                    ' becomes 60 and a 61-62 size becomes 62.
-                    averageMMCountBySize = CInt((sizeMin + sizeMax) / 2)
+                    ' The midpoint keeps its fraction, so a 60-61 size gives 60.5 and a 61-62
+                    ' size gives 61.5.
+                    averageMMCountBySize = (sizeMin + sizeMax) / 2
                 End If
 
                 Dim PercentOfGrade As Decimal = newRow.NzDec("PackedWeight") / units
@@ -340,7 +353,7 @@ Partial Public Class RunPackoutReportBRADANOR
     End Sub
 
     Private Sub ReportFooter_BeforePrint(sender As Object, e As System.Drawing.Printing.PrintEventArgs) Handles ReportFooter.BeforePrint
-        Dim reportComment As String = GetCurrentColumnValue("PackoutReportComments")
+        Dim reportComment As String = Convert.ToString(GetCurrentColumnValue("PackoutReportComments"))
         Me.lblPackoutReportComments.Text = reportComment
     End Sub
     Private Sub GroupFooter4_BeforePrint(sender As Object, e As System.Drawing.Printing.PrintEventArgs) Handles GroupFooter4.BeforePrint

@@ -77,7 +77,7 @@ Partial Public Class RunPackoutReportBRADANORCombined
         ' CopyToDataTable throws on an empty sequence, which is why the count is checked first.
         Dim dtGrade As DataTable = gradeRows.CopyToDataTable
         Dim gradeWeight As Decimal = dtGrade.AsEnumerable.Sum(Function(row) row.NzDec("PackedWeight"))
-        If gradeWeight <> 0 Then
+        If gradeWeight <> 0 AndAlso primaryWeight <> 0 Then
             percentOfTotal = gradeWeight / primaryWeight
         End If
         ' The grade total is always its whole grade, so this is fixed at 100%.
@@ -95,19 +95,18 @@ Partial Public Class RunPackoutReportBRADANORCombined
                 Dim mmCount As String = dr.NzStr("MMCount")
                 Dim mmCountMin As Integer = dr.NzInt("MMCountMin")
                 Dim mmCountMax As Integer = dr.NzInt("MMCountMax")
-                Dim averageMmCount As Integer
+                Dim averageMmCount As Decimal
                 If mmCountMax = 0 Then
                     averageMmCount = mmCountMin
                 Else
-                    ' A range uses the midpoint of its min and max, and CInt rounds halves to
-                    ' even, so 20 to 25 gives 22. A zero max means a single count, so the min is
-                    ' used alone.
-                    averageMmCount = CInt((mmCountMin + mmCountMax) / 2)
+                    ' A range uses the midpoint of its min and max, fraction kept, so 20 to 25
+                    ' gives 22.5. A zero max means a single count, so the min is used alone.
+                    averageMmCount = (mmCountMin + mmCountMax) / 2
                 End If
                 Dim average As Decimal
                 ' Each row's share of the grade's packed weight is its weighting, and the shares
                 ' sum to 1. A row with 30 of 100 kg at count 22 adds 6.6 to the average.
-                average = dr.NzDec("PackedWeight") / gradeWeight
+                average = If(gradeWeight = 0, 0D, dr.NzDec("PackedWeight") / gradeWeight)
                 averageWeigth = averageWeigth + averageMmCount * average
             Next
             lblAverageSizeOfGrade.Text = String.Format("{0:0.00}", averageWeigth)

@@ -64,7 +64,7 @@ Partial Public Class RunPackoutReportDalvaTroDorviVia
                             c.Borders = DevExpress.XtraPrinting.BorderSide.None
                             If c Is r.cells(0) Then
                                 c.Borders = c.Borders Or DevExpress.XtraPrinting.BorderSide.Left
-                            ElseIf c Is Me.tableDetail.Rows.LastRow.Cells(r.cells.Count - 1) Then
+                            ElseIf c Is r.cells(r.cells.Count - 1) Then
                                 c.Borders = c.Borders Or DevExpress.XtraPrinting.BorderSide.Right
                             End If
                         Next
@@ -184,14 +184,13 @@ Partial Public Class RunPackoutReportDalvaTroDorviVia
                         Dim monoMMCount As String = NzStr(r, "MMCount")
                         Dim minMMCount As Integer = NzInt(r, "MMCountMin")
                         Dim maxMMCount As Integer = NzInt(r, "MMCountMax")
-                        Dim averageStemCount As Integer
+                        Dim averageStemCount As Decimal
                         ' A zero maximum marks a single size, so the minimum is used on its own.
                         If maxMMCount = 0 Then
                             averageStemCount = minMMCount
                         Else
-                            ' The division yields a Double that VB rounds to even when assigned to
-                            ' Integer, so sizes 30 and 33 give 32 but 30 and 31 give 30.
-                            averageStemCount = (minMMCount + maxMMCount) / 2
+                            ' The midpoint is kept as a decimal, so sizes 30 and 31 give 30.5.
+                            averageStemCount = (minMMCount + maxMMCount) / 2D
                         End If
 
                         Dim percentageOfGrade = 0D
@@ -247,7 +246,7 @@ Partial Public Class RunPackoutReportDalvaTroDorviVia
 
     Private Sub ReportFooter_BeforePrint(sender As System.Object, e As System.Drawing.Printing.PrintEventArgs) Handles ReportFooter.BeforePrint
 
-        Dim comments As String = CStr(GetCurrentColumnValue("PackoutReportComments"))
+        Dim comments As String = Convert.ToString(GetCurrentColumnValue("PackoutReportComments"))
         Me.lblPackoutReportComments.Text = comments
 
     End Sub

@@ -92,7 +92,7 @@ Partial Public Class RunPackoutReportDalvaTroDorviVia
                     charWeight = ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, CInt(GetCurrentColumnValue("PackrunId")))
                     totalTces += packedKgs / charWeight
                 Else
-                    totalTces += checkBasis.Sum(Function(x) x.NzDec("ProductTCEs"))
+                    totalTces += g.Sum(Function(x) x.NzDec("ProductTCEs"))
                 End If
                 totalKgs += packedKgs
             Next
@@ -195,6 +195,8 @@ Partial Public Class RunPackoutReportDalvaTroDorviVia
     Private Sub XrTableCell2_BeforePrint(sender As Object, e As PrintEventArgs) Handles XrTableCell2.BeforePrint
         If CBool(GetCurrentColumnValue("IsWaste")) Then
             XrTableCell2.ForeColor = Color.White
+        Else
+            XrTableCell2.ForeColor = Color.Empty
         End If
     End Sub
 

@@ -36,9 +36,8 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
         If ds.Rows.Count = 0 Then Exit Sub
 
         Dim dv = ds.AsEnumerable().Where(Function(dr) dr.NzStr("ProductSizeCode") = productSize And dr.NzStr("GradeCode") = gradeCode)
-        ' The grade share divides by packed weight summed across the whole table, not only this
-        ' grade or size.
-        Dim marketableTotals = ds.AsEnumerable().Where(Function(dr) dr.NzInt("Marketable") = True).Sum(Function(dr) dr.NzDec("PackedWeight"))
+        ' The grade share divides by packed weight summed across every size of this grade.
+        Dim marketableTotals = ds.AsEnumerable().Where(Function(dr) dr.NzStr("GradeCode") = gradeCode).Sum(Function(dr) dr.NzDec("PackedWeight"))
         Dim grandTotalWtInGroup As Decimal = 0
 
         If dv.Count = 0 Then Exit Sub
@@ -69,7 +68,7 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
 
                     If cell Is row.cells(0) Then
                         cell.Borders = cell.Borders Or DevExpress.XtraPrinting.BorderSide.Left
-                    ElseIf cell Is tableDetail.Rows.LastRow.Cells.Item(row.cells.Count - 1) Then
+                    ElseIf cell Is row.cells(row.cells.Count - 1) Then
                         cell.Borders = cell.Borders Or DevExpress.XtraPrinting.BorderSide.Right
                     End If
                 Next
@@ -189,7 +188,7 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
         lblPercentOfTotalTotal.Text = String.Format("{0:0.00%}", avgPercent)
 
         If CBool(Me.GetCurrentColumnValue("Marketable")) Then
-            Dim mmcount As Integer
+            Dim mmcount As Decimal
             Dim mmcountMin As Integer
             Dim mmcountMax As Integer
             Dim avg As Decimal
@@ -203,8 +202,8 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
                 If mmcountMax = 0 Then
                     mmcount = mmcountMin
                 Else
-                    ' CInt rounds half to even, so 61 and 64 give 62.5, which becomes 62.
-                    mmcount = CInt((mmcountMin + mmcountMax) / 2)
+                    ' The midpoint keeps its fraction, so 61 and 64 give 62.5.
+                    mmcount = (mmcountMin + mmcountMax) / 2
                 End If
                 Dim perc As Decimal = 0
 
@@ -264,7 +263,7 @@ Partial Public Class RunPackoutReportDalvaTroIxrolio
 
     Private Sub ReportFooter_BeforePrint(ByVal sender As Object, ByVal e As PrintEventArgs) Handles ReportFooter.BeforePrint
         'Footer Comments
-        Dim comments = CStr(GetCurrentColumnValue("PackoutReportComments"))
+        Dim comments = Convert.ToString(GetCurrentColumnValue("PackoutReportComments"))
 
         'Display
         lblPackoutReportComments.Text = comments

@@ -87,7 +87,7 @@ Partial Public Class RunPackoutReportEVRETO
                     tces += weightSum / boxesPerTray
                 Else
                     'add tces from tce field in table
-                    tces += Aggregate row In markenterResults
+                    tces += Aggregate row In grade
                             Into Sum(row.NzDec("ProductTCEs"))
                 End If
                 'add weight to total
@@ -186,6 +186,8 @@ Partial Public Class RunPackoutReportEVRETO
     Private Sub XrTableCell2_BeforePrint(sender As Object, e As PrintEventArgs) Handles XrTableCell2.BeforePrint
         If CBool(GetCurrentColumnValue("IsWaste")) Then
             XrTableCell2.ForeColor = Color.White
+        Else
+            XrTableCell2.ForeColor = Color.Empty
         End If
     End Sub
 

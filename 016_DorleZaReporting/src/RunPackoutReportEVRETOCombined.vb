@@ -154,7 +154,7 @@ Partial Public Class RunPackoutReportEVRETOCombined
             If _packoutReportDt.Rows.Count > 0 Then
                 ' TotalPackedWeight is read from the first row of each packrun, so a packrun with
                 ' three rows of 500 adds 500, not 1500.
-                totalTippedWeight = _packoutReportDt.AsEnumerable.GroupBy(Function(x) x("PackrunId")).Sum(Function(g) CInt(g.First.Item("TotalPackedWeight")))
+                totalTippedWeight = _packoutReportDt.AsEnumerable.GroupBy(Function(x) x("PackrunId")).Sum(Function(g) CDec(g.First.Item("TotalPackedWeight")))
             End If
         End If
 
@@ -174,16 +174,18 @@ Partial Public Class RunPackoutReportEVRETOCombined
 
         Dim db As Microsoft.Practices.EnterpriseLibrary.Data.Database
         Dim result As Integer
-        ' crates stays -1 only when the totals query fails or returns no row. That value blanks
-        ' the crates label further down.
+        ' crates stays -1 only when there is no supplier produce run to query or the totals query
+        ' returns no row. That value blanks the crates label further down.
         Dim tippedTotals As DataTable, crates As Integer = -1
 
 
         db = DirectCast(_sysArgs, SystemArguments).Db
 
-        ' Any failure here is swallowed, so the report still loads without the Units and Crates
+        ' A failing query is passed on to the caller instead of leaving out the Units and Crates
         ' columns.
         Try
+            ' With no supplier produce run the id list is empty, and "IN ()" is not valid SQL.
+            If Not packrunsTipped.Any() Then Exit Try
             Dim cmd = db.GetSqlStringCommand(packrunsTippedQuery)
             tippedTotals = Data.ExecuteDataTable(_sysArgs, Nothing, cmd)
 
@@ -215,7 +217,7 @@ Partial Public Class RunPackoutReportEVRETOCombined
                 _packoutReportDt.Columns.Add(cratesCol)
             End If
         Catch ex As Exception
-
+            Throw
         End Try
 
         If crates = -1 Then

@@ -66,7 +66,7 @@ Partial Public Class RunPackoutReportEvtaLia
         ' Class 1 TCEs across all rows of the data source, divided by bins tipped. For example,
         ' 600 trays over 40 bins shows 15.00.
         If class1Grade.Count > 0 AndAlso GetCurrentColumnValue("TippedQuantity") > 0 Then
-            lblClass1TraysPerBin.Text = Format(CDec(class1Grade.Sum(Function(y) CInt(y("TCEs")))) / GetCurrentColumnValue("TippedQuantity"), "#,0.00")
+            lblClass1TraysPerBin.Text = Format(CDec(class1Grade.Sum(Function(y) y.NzDec("TCEs"))) / GetCurrentColumnValue("TippedQuantity"), "#,0.00")
         Else
             lblClass1TraysPerBin.Text = 0.0
         End If
@@ -78,6 +78,7 @@ Partial Public Class RunPackoutReportEvtaLia
             If _rejectAnalysisReport Is Nothing Then
                 XrPageBreak1.Visible = False
                 XrSubRejectAnalysis.Visible = False
+                tableRowRepackLosses.Visible = False
             Else
                 Dim rejectAnalysis = New RejectAnalysisReport(_sysArgs)
                 rejectAnalysis.DataSource = _rejectAnalysisReport
@@ -87,9 +88,9 @@ Partial Public Class RunPackoutReportEvtaLia
                 tableRowRepackLosses.Visible = False
             End If
         Else
-            Dim manyPackruns = _packoutReportDt.AsEnumerable.Where(Function(row) _packrunIds.First = row("PackrunId"))
-            ' Distinct makes each distinct total count once however many rows repeat it.
-            Dim totalPackout = manyPackruns.Select(Function(row) row.NzDec("TotalPackedWeight")).Distinct.Sum()
+            Dim manyPackruns = _packoutReportDt.AsEnumerable.Where(Function(row) _packrunIds.Contains(CInt(row("PackrunId"))))
+            ' Each packrun's total is taken once, from its first row, however many rows repeat it.
+            Dim totalPackout = manyPackruns.GroupBy(Function(row) CInt(row("PackrunId"))).Sum(Function(g) g.First().NzDec("TotalPackedWeight"))
             Dim totalTippedWeight = CDec(_packoutReportDt.AsEnumerable.FirstOrDefault()("TippedWeight"))
             ' This goes negative when tipped weight exceeds packout. For example, 950 - 1,000
             ' gives -50.

@@ -83,20 +83,19 @@ Partial Public Class RunPackoutReportFenmeBex
                 Dim liLow = dr.NzInt("MMCountMin")
                 Dim liHigh = dr.NzInt("MMCountMax")
 
-                Dim currentMMCount As Integer
+                Dim currentMMCount As Decimal
                 ' A zero MMCountMax means the size is a single count rather than a range, so the
                 ' minimum is used on its own.
                 If liHigh = 0 Then
                     currentMMCount = liLow
                 Else
-                    ' The midpoint is rounded to a whole count. For example, 70 and 75 give 72.5,
-                    ' which is stored as 72 because VB rounds halves to even.
-                    currentMMCount = (liLow + liHigh) / 2
+                    ' The midpoint is kept as a decimal. For example, 70 and 75 give 72.5.
+                    currentMMCount = (liLow + liHigh) / 2D
                 End If
 
                 ' Each row counts in proportion to its share of the grade's packed weight. For
                 ' example, 60 kg at count 72 and 40 kg at count 80 give 0.6×72 + 0.4×80 = 75.2.
-                Dim weighingFactor As Decimal = dr.NzDec("PackedWeight") / totalPackedWeight
+                Dim weighingFactor As Decimal = If(totalPackedWeight = 0, 0D, dr.NzDec("PackedWeight") / totalPackedWeight)
 
                 liTotalMMCount += currentMMCount * weighingFactor
             Next
@@ -112,7 +111,7 @@ Partial Public Class RunPackoutReportFenmeBex
 
 
     Private Sub ReportFooter_BeforePrint(sender As Object, e As Printing.PrintEventArgs) Handles ReportFooter.BeforePrint
-        Dim lsComment As String = CType(Me.GetCurrentColumnValue("PackoutReportComments"), String)
+        Dim lsComment As String = Convert.ToString(Me.GetCurrentColumnValue("PackoutReportComments"))
         lblPackoutReportComments.Text = lsComment
     End Sub
 

@@ -153,7 +153,7 @@ Partial Public Class RunPackoutReportFenmeBex
 
                 Dim dbCmd = .GetSqlStringCommand(sql)
                 ' Only the first packrun id is queried, even when several runs are loaded. With an
-                ' empty list, the exception is caught below and Units and Crates are not added.
+                ' empty list, the exception is passed on to the caller.
                 .AddInParameter(dbCmd, "PackrunId", DbType.Int32, _packrunIds.First)
                 Dim tippedDt = Torvovia.Core.Data.ExecuteDataTable(_sysArgs, Nothing, dbCmd)
                 If tippedDt.Rows.Count > 0 Then
@@ -186,7 +186,7 @@ Partial Public Class RunPackoutReportFenmeBex
                 End If
 
             Catch ex As Exception
-
+                Throw
             End Try
 
         End With
@@ -220,7 +220,7 @@ Partial Public Class RunPackoutReportFenmeBex
 
         Dim sizeCodeFirst, sizeCodeLast As String
         Dim GradeOrChildMarketableWeight As Decimal
-        Dim totalMarketableWeight As Integer
+        Dim totalMarketableWeight As Decimal
         Dim gradePercentage As Decimal = 0
         Dim totalPercentage As Decimal = 0
 
@@ -244,9 +244,8 @@ Partial Public Class RunPackoutReportFenmeBex
                               And row.Field(Of Boolean)("Marketable") = True _
                               And row.Field(Of Boolean)("IsRegrade") = True
 
-        ' CInt rounds each weight to a whole number using banker's rounding, so 12.5 becomes 12
-        ' and 13.5 becomes 14.
-        totalMarketableWeight = (From dr As DataRow In allGradeRegradesDt Select CInt(dr("PackedWeight"))).Sum()
+        ' Each weight is summed as a decimal, so fractions are kept and a null weight counts as 0.
+        totalMarketableWeight = (From dr As DataRow In allGradeRegradesDt Select dr.NzDec("PackedWeight")).Sum()
 
         Dim rowOfMarketableSize = From row As DataRow In dt
                               Where row.Field(Of String)("GradeCode") = GradeCode _
@@ -261,7 +260,11 @@ Partial Public Class RunPackoutReportFenmeBex
         sizeCodeLast = CStr((From dr In rowOfMarketableSizeLast Select (dr("ProductSizeCode"))).Max)
 
         ' CopyToDataTable throws on an empty sequence, so an empty match has to return before it.
-        If GradeOrChildMarketableDt.Count = 0 Then Return
+        If GradeOrChildMarketableDt.Count = 0 Then
+            lblPercentOfTotal.Text = String.Format("{0:0.00%}", gradePercentage)
+            lblPercentOfGrade.Text = String.Format("{0:0.00%}", totalPercentage)
+            Return
+        End If
 
 
         Dim dt2 = GradeOrChildMarketableDt.CopyToDataTable()
@@ -303,7 +306,9 @@ Partial Public Class RunPackoutReportFenmeBex
             End If
             ' For example, 300 out of a grade regrade total of 600 gives 0.5, which is shown as
             ' 50.00%.
-            totalPercentage = GradeOrChildMarketableWeight / CDec(totalMarketableWeight)
+            If totalMarketableWeight <> 0 Then
+                totalPercentage = GradeOrChildMarketableWeight / CDec(totalMarketableWeight)
+            End If
 
         End If
 

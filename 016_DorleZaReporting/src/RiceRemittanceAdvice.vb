@@ -62,13 +62,6 @@ Partial Public Class RiceRemittanceAdvice
 
     Private Property _sysArgs As ISystemArguments
     Private Property _paymentInvoice As PaymentInvoice
-    Private ReadOnly Property FirstRow As DataRow
-        Get
-            ' Returns Nothing when the table has no rows. If DataSource is not a DataTable, the
-            ' cast throws.
-            Return CType(MyBase.DataSource, DataTable).AsEnumerable().FirstOrDefault()
-        End Get
-    End Property
 
     ''' <summary>
     ''' This needs a non-null paymentInvoice from the constructor, which does not check for Nothing.

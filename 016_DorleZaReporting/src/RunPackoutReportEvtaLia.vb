@@ -112,7 +112,7 @@ Partial Public Class RunPackoutReportEvtaLia
                 Else
                     XrTableCell7.ForeColor = Color.Black 'The Default from Designer
                     XrTableCell1.ForeColor = Color.Black 'The Default from Designer
-                    XrTableCell8.Text = (From dr In dt Where dr("GradeCode") = currentGrade AndAlso (IsDBNull(dr("IsWaste")) OrElse Not CBool(dr("IsWaste")))).Sum(Function(s) CType(s("TCEs"), Integer))
+                    XrTableCell8.Text = Format((From dr In dt Where dr("GradeCode") = currentGrade AndAlso (IsDBNull(dr("IsWaste")) OrElse Not CBool(dr("IsWaste")))).Sum(Function(s) s.NzDec("TCEs")), "#,0.00")
                 End If
                 Dim nonWasteRows = From row In dt
                                    Where row("GradeCode") = currentGrade AndAlso row("ProductSizeCode") = currentSize AndAlso (IsDBNull(row("IsWaste")) OrElse Not CBool(row("IsWaste")))
@@ -171,15 +171,15 @@ Partial Public Class RunPackoutReportEvtaLia
                             Dim mmCount As String = dr.NzStr("MMCount")
                             Dim mmCountMin As Integer = dr.NzInt("MMCountMin")
                             Dim mmCountMax As Integer = dr.NzInt("MMCountMax")
-                            Dim averageMMCount As Integer
+                            Dim averageMMCount As Decimal
 
                             ' A zero maximum means the size has a single count, so the minimum is
-                            ' used alone. CInt rounds halves to even: 65.5 becomes 66, and 66.5
-                            ' also becomes 66.
+                            ' used alone; otherwise the midpoint is kept as a decimal, so 65 and 66
+                            ' give 65.5.
                             If mmCountMax = 0 Then
                                 averageMMCount = mmCountMin
                             Else
-                                averageMMCount = CInt((mmCountMin + mmCountMax) / 2)
+                                averageMMCount = (mmCountMin + mmCountMax) / 2D
                             End If
 
                             Dim average As Decimal = 0
@@ -204,7 +204,7 @@ Partial Public Class RunPackoutReportEvtaLia
                         lblUnitTotal.Text = Format(tableFiltered.Sum(Function(y) y.NzDec("PackedWeight")), "#,0.00")
                     Else
                         Dim tableFiltered = From dr In dt Where dr("GradeCode") = GetCurrentColumnValue("GradeCode")
-                        lblUnitTotal.Text = Format(tableFiltered.Sum(Function(y) CType(y("TCEs"), Integer)), "#,0.00")
+                        lblUnitTotal.Text = Format(tableFiltered.Sum(Function(y) y.NzDec("TCEs")), "#,0.00")
                     End If
                 End If
             End If

@@ -97,9 +97,11 @@ Public Class RunPackoutReportObvoToRun
 
             Dim timeElapsed = endDateTime.Subtract(startDateTime)
 
-            ' Whole hours and whole minutes are truncated, so 95 minutes 30
-            ' seconds elapsed shows as "1h 35m".
-            lblTotalRunTime.Text = String.Format("{0}h {1}m", CInt(Math.Truncate(timeElapsed.TotalHours)), timeElapsed.Minutes)
+            ' Any part minute rounds up to the next whole minute, and hours are taken from the
+            ' total minutes, so 95 minutes 30 seconds elapsed shows as "1h 36m" and 95 minutes
+            ' exactly as "1h 35m".
+            Dim totalMinutes As Int64 = (timeElapsed.Ticks + TimeSpan.TicksPerMinute - 1) \ TimeSpan.TicksPerMinute
+            lblTotalRunTime.Text = String.Format("{0}h {1}m", totalMinutes \ 60, totalMinutes Mod 60)
         Else
             lblTotalRunTime.Text = String.Empty
         End If

@@ -664,8 +664,6 @@ Public Class QMService
             End Using
             palletDataSet.Merge(palletDataTable)
 
-            palletWhereFilter = Torvovia.Core.Data.CreateWhereFromArrayList(filterArguments)
-
             sqlStmt = "SELECT Pallet.PalletId, Pallet.PalletNumber, COUNT(Pack.PackID) AS Quantity, " &
                         "Packrun.PackrunCode, Batch.BatchCode, " &
                         "Supplier.SupplierCode, Supplier.SupplierDescription, PackrunQCLot.LotNumber AS QCLotNumber " &

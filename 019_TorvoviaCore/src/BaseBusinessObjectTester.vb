@@ -31,8 +31,8 @@ Public MustInherit Class BaseBusinessObjectTester(Of T As {BaseBusinessClass})
 
     ''' <summary>
     ''' A setup failure always ends the run, whatever ContinueTestingOnError says. A later
-    ''' step failure jumps straight to CleanupTestEnvironment. Exceptions thrown by event handlers inside a
-    ''' Try are reported as that step's error.
+    ''' step failure jumps straight to CleanupTestEnvironment unless ContinueTestingOnError is
+    ''' set. Exceptions thrown by event handlers inside a Try are reported as that step's error.
     ''' </summary>
     Public Overridable Sub RunTests() Implements IBusinessObjectTester.RunTests
         Try

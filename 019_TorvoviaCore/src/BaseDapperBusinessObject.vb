@@ -815,7 +815,7 @@ Public MustInherit Class BaseDapperBusinessObject(Of TKey, TModel As BaseDapperE
     End Function
 
     Private Function IDapperBusinessObject_ListIsUnique(models As IEnumerable(Of IDapperQueryModel), model As IDapperQueryModel) As Boolean Implements IDapperBusinessObject.ListIsUnique
-        If TypeOf model Is IDapperQueryModel Then
+        If model IsNot Nothing Then
             ' The list is passed on as it is.
             Return ListIsUnique(models, model)
         Else

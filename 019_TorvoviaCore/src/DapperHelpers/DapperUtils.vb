@@ -199,8 +199,8 @@ Public Class DapperUtils
 
             If args IsNot Nothing AndAlso args.MaxRecordCount > 0 Then
                 query = query.Trim()
-                ' Unlike the sync version, only a "SELECT " prefix followed by a space, in any case,
-                ' gets the TOP clause. args may be Nothing here too.
+                ' Unlike the sync version, only "SELECT" followed by a space, in any case, gets the
+                ' TOP clause. args may be Nothing here too.
                 If (query.ToUpper().StartsWith("SELECT ")) Then
                     query = String.Format(" SELECT TOP({0}) {1}", args.MaxRecordCount, query.Substring(6))
                 End If

@@ -98,16 +98,12 @@ Partial Public Class DalvaTroConsignmentNote
 
             If pi1.OpenRecordByPalletId(p.ID).Result = IMethodResult.MethodResultStatus.Success Then
                 ' An indicator record has only one type, so at most one of the two cells gets a
-                ' code. The other cell is blanked because the cells are reused for every row.
+                ' code.
                 If pi1.PalletIndicator.PalletIndicatorType.PalletIndicatorTypeCode = "PALLETIND1" Then
                     lblPalletInd1.Text = pi1.PalletIndicator.PalletIndicatorCode
-                Else
-                    lblPalletInd1.Text = ""
                 End If
                 If pi1.PalletIndicator.PalletIndicatorType.PalletIndicatorTypeCode = "PALLETIND2" Then
                     lblPalletInd2.Text = pi1.PalletIndicator.PalletIndicatorCode
-                Else
-                    lblPalletInd2.Text = ""
                 End If
             End If
             pi1 = Nothing

@@ -281,7 +281,7 @@ Partial Public Class PackrunSummaryYTDSub
         For Each g2 In groupRows.GroupBy(Function(x) CBool(x("FillByWeight")))
             Dim g2Table = g2.CopyToDataTable
             If g2(0)("FillByWeight") Then
-                tces += g2.GroupBy(Function(x) x("PackrunId")).Sum(Function(pr) pr.Sum(Function(x) x.NzDec("PackedWeight")) / ReportHelper.GetDalvatroPackoutProductWeight(mSysArgs, pr.Key))
+                tces += ReportHelper.WeightFilledTces(mSysArgs, g2)
             Else
                 tces += g2.Sum(Function(x) x.NzDec("ProductTCEs"))
             End If

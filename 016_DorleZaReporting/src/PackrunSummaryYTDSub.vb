@@ -93,8 +93,7 @@ Partial Public Class PackrunSummaryYTDSub
 
                 Dim currentWeight = (From x In grp Select x.NzDec("PackedWeight")).Sum()
                 ' Each packrun's weight is divided by that packrun's own packout product weight.
-                Dim tces = (From pr In grp.GroupBy(Function(x) x("PackrunId"))
-                            Select (From x In pr Select x.NzDec("PackedWeight")).Sum() / ReportHelper.GetDalvatroPackoutProductWeight(mSysArgs, pr.Key)).Sum()
+                Dim tces = ReportHelper.WeightFilledTces(mSysArgs, grp)
 
                 tmpTces += tces
                 tmpKgs += currentWeight
@@ -136,8 +135,7 @@ Partial Public Class PackrunSummaryYTDSub
 
                 Dim currentWeight = (From x In grp Select x.NzDec("PackedWeight")).Sum()
                 ' Each packrun's weight is divided by that packrun's own packout product weight.
-                Dim tces = (From pr In grp.GroupBy(Function(x) x("PackrunId"))
-                            Select (From x In pr Select x.NzDec("PackedWeight")).Sum() / ReportHelper.GetDalvatroPackoutProductWeight(mSysArgs, pr.Key)).Sum()
+                Dim tces = ReportHelper.WeightFilledTces(mSysArgs, grp)
 
                 tmpTces += tces
                 tmpKgs += currentWeight

@@ -66,8 +66,7 @@ Partial Public Class PackrunSummaryYTDSubVelralin
         ' Only standard packruns are kept for the year-to-date figures. When no row matches,
         ' an empty table with the same columns is kept instead. Each row
         ' must have a PackrunTypeID column.
-        Dim standardRows = ytdData.AsEnumerable().Where(Function(w) w("PackrunTypeID") = PackrunTypeIndex.Standard)
-        _ytdData = If(standardRows.Any(), standardRows.CopyToDataTable(), ytdData.Clone())
+        _ytdData = Torvovia.Core.RadExtensions.CopyToDataTableElseClone(ytdData.AsEnumerable().Where(Function(w) w("PackrunTypeID") = PackrunTypeIndex.Standard))
     End Sub
     Private Sub PackrunSummaryYTDSub_BeforePrint(sender As Object, e As Drawing.Printing.PrintEventArgs) Handles Me.BeforePrint
 

@@ -1507,6 +1507,17 @@ Public Class ReportHelper
         End If
         Return 0
     End Function
+
+    ''' <summary>
+    ''' Tray equivalents of weight-filled rows: each packrun's packed kilograms divided by that
+    ''' packrun's own packout product weight (GetDalvatroPackoutProductWeight), summed. For example,
+    ''' 90 kg of one run at 15 kg per tray gives 6. A zero product weight makes the Decimal division
+    ''' throw.
+    ''' </summary>
+    Public Shared Function WeightFilledTces(sysArgs As Torvovia.Interfaces.ISystemArguments, rows As IEnumerable(Of DataRow)) As Decimal
+        Return rows.GroupBy(Function(x) x.NzInt("PackrunId")).
+            Sum(Function(pg) pg.Sum(Function(x) x.NzDec("PackedWeight")) / GetDalvatroPackoutProductWeight(sysArgs, pg.Key))
+    End Function
     'Generate the Order Shipment Summary report for the given order 
     Public Shared Function CreateOrderShipmentSummaryReport(sysArgs As Torvovia.Interfaces.ISystemArguments, orderId As Integer) As XtraReport
         Dim report As XtraReport = Nothing

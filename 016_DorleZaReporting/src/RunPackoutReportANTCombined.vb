@@ -126,10 +126,8 @@ Public Class RunPackoutReportANTCombined
             _ytdStartDate = (From x As DataRow In DirectCast(DataSource, DataTable) Select RadExtensions.EndOfDay(CDate(x("StartDateTime")))).Max()
         End If
 
-        ' Set the packoutreport Datatable
-        Dim summaryDt As DataTable = New DorleZa.BusinessObjects.vw_RunPackoutSummaryReport(_sysArgs, Nothing).ListAsDataTable(filterArguments)
-        Dim orderedRows = From x As DataRow In summaryDt Order By x("Tag")
-        _packoutReportDt = If(orderedRows.Any(), orderedRows.CopyToDataTable(), summaryDt.Clone())
+        ' Set the packoutreport Datatable, ordered by Tag. With no rows it keeps the view's columns.
+        _packoutReportDt = New DorleZa.BusinessObjects.vw_RunPackoutSummaryReport(_sysArgs, Nothing).ListAsDataTable(filterArguments).AsEnumerable().OrderBy(Function(x) x("Tag")).CopyToDataTableElseClone()
 
         _batchCodes = (From row As DataRow In _packoutReportDt Select RadExtensions.NzStr(row, "BatchCode")).Distinct().ToList()
 
@@ -266,8 +264,7 @@ Public Class RunPackoutReportANTCombined
             ' For weight-filled products, TCEs are each packrun's kilograms divided by that
             ' packrun's per-tray weight, so 90 kg at 15 kg per tray gives 6.00. The current row's
             ' value stays in _rejectTrays and is later printed in the report footer note.
-            _rejectTces = matchingRows.GroupBy(Function(x) RadExtensions.NzInt(x, "PackrunId")).
-                Sum(Function(pg) pg.Sum(Function(x) RadExtensions.NzDec(x, "PackedWeight")) / ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, pg.Key))
+            _rejectTces = ReportHelper.WeightFilledTces(_sysArgs, matchingRows)
 
             lblTCEsdetail.Text = Format(_rejectTces, "#,0.00")
             lblKgsDetail.Text = Format(totalRejectWeight, "#,0.00")
@@ -362,8 +359,7 @@ Public Class RunPackoutReportANTCombined
             If CBool(itms.data(0)("FillByWeight")) Then
                 _rejectTrays = ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, CInt(GetCurrentColumnValue("PackrunId")))
                 Dim kgTotal As Decimal = (From x As DataRow In itms.Data Select RadExtensions.NzDec(x, "PackedWeight")).Sum()
-                Dim tceGroupTotal As Decimal = itms.Data.GroupBy(Function(x) RadExtensions.NzInt(x, "PackrunId")).
-                    Sum(Function(pg) pg.Sum(Function(x) RadExtensions.NzDec(x, "PackedWeight")) / ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, pg.Key))
+                Dim tceGroupTotal As Decimal = ReportHelper.WeightFilledTces(_sysArgs, itms.Data)
 
                 tceTotal += tceGroupTotal
                 kgsTotal += kgTotal
@@ -430,8 +426,7 @@ Public Class RunPackoutReportANTCombined
 
                 If CBool(itms.data(0)("FillByWeight")) Then
                     ' Each packrun's kilograms are divided by that packrun's own tray weight.
-                    totalTces += itms.Data.GroupBy(Function(x) RadExtensions.NzInt(x, "PackrunId")).
-                        Sum(Function(pg) pg.Sum(Function(x) RadExtensions.NzDec(x, "PackedWeight")) / ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, pg.Key))
+                    totalTces += ReportHelper.WeightFilledTces(_sysArgs, itms.Data)
                 Else
                     totalTces += (From x As DataRow In itms.Data Select RadExtensions.NzDec(x, "ProductTCEs")).Sum()
                 End If

@@ -123,9 +123,7 @@ Public Class RunPackoutReportASPCombined
         ' Latest run start, moved to end of day. An empty caller's table gives the default date.
         _ytdStartDate = (From x As DataRow In CType(DataSource, DataTable) Select CType(x("StartDateTime"), Date).EndOfDay).DefaultIfEmpty.Max
         ' Ordered by Tag. When the filter returns no rows, the table keeps the view's columns.
-        Dim summaryDt As DataTable = New vw_RunPackoutSummaryReportASP(_sysArgs, Nothing).ListAsDataTable(filterArgs)
-        Dim summaryRows = (From x As DataRow In summaryDt.AsEnumerable Select x Order By x("Tag")).ToList
-        _packoutReportDt = If(summaryRows.Count > 0, summaryRows.CopyToDataTable, summaryDt.Clone)
+        _packoutReportDt = New vw_RunPackoutSummaryReportASP(_sysArgs, Nothing).ListAsDataTable(filterArgs).AsEnumerable.OrderBy(Function(x) x("Tag")).CopyToDataTableElseClone
         _batchCodes = (From row In _packoutReportDt.AsEnumerable Select row.NzStr("BatchCode")).Distinct.ToList
 
         'Calculate the Tipped Weight for the current packrun
@@ -258,8 +256,7 @@ Public Class RunPackoutReportASPCombined
 
             Dim rejectKgs As Decimal = (From x As DataRow In dtBySizeAndPackType Select x.NzDec("PackedWeight")).Sum
             ' Each packrun's kilograms are divided by that packrun's own tray weight.
-            _rejectTces = dtBySizeAndPackType.GroupBy(Function(x) x.NzInt("PackrunId")).
-                Sum(Function(pg) pg.Sum(Function(x) x.NzDec("PackedWeight")) / Reporting.ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, pg.Key))
+            _rejectTces = Reporting.ReportHelper.WeightFilledTces(_sysArgs, dtBySizeAndPackType)
             lblTCEsdetail.Text = Format(_rejectTces, "#,0.00")
             lblKgsDetail.Text = Format(rejectKgs, "#,0.00")
         Else
@@ -419,8 +416,7 @@ Public Class RunPackoutReportASPCombined
                 Dim totalKgRejects As Decimal = (From row In rejectGroup Select row.NzDec("PackedWeight")).Sum
                 If CBool(rejectGroup(0).Item("FillByWeight")) Then
                     ' Each packrun's kilograms are divided by that packrun's own tray weight.
-                    totalTces += rejectGroup.GroupBy(Function(x) x.NzInt("PackrunId")).
-                        Sum(Function(pg) pg.Sum(Function(x) x.NzDec("PackedWeight")) / Reporting.ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, pg.Key))
+                    totalTces += Reporting.ReportHelper.WeightFilledTces(_sysArgs, rejectGroup)
                 Else
                     totalTces += (From row As DataRow In rejectGroup Select row.NzDec("ProductTCEs")).Sum
                 End If

@@ -408,8 +408,7 @@ Public Class RunPackoutReportDalvaTroStandardCombined
                         _rejectTrays = ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, GetCurrentColumnValue("PackrunId"))
                         Dim rweight As Decimal = pekrowgroup.Sum(Function(x) x.NzDec("PackedWeight"))
                         ' Each packrun's kilograms are divided by that packrun's own tray weight.
-                        Dim rTce = pekrowgroup.GroupBy(Function(x) x.NzInt("PackrunId")).
-                            Sum(Function(pg) pg.Sum(Function(x) x.NzDec("PackedWeight")) / ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, pg.Key))
+                        Dim rTce = ReportHelper.WeightFilledTces(_sysArgs, pekrowgroup)
                         TCEs += rTce
                         KGs2 += rweight
                         ' The marketable totals are only ever added to here, never reset, and
@@ -490,8 +489,7 @@ Public Class RunPackoutReportDalvaTroStandardCombined
                 If CBool(item(0)("FillByWeight")) Then
                     ' Each packrun's weighed rejects are converted to TCEs with that packrun's
                     ' own kg per tray.
-                    totalTCEs += item.GroupBy(Function(x) x.NzInt("PackrunId")).
-                        Sum(Function(pg) pg.Sum(Function(x) x.NzDec("PackedWeight")) / ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, pg.Key))
+                    totalTCEs += ReportHelper.WeightFilledTces(_sysArgs, item)
                 Else
                     totalTCEs += item.Sum(Function(x) x.NzDec("ProductTCEs"))
                 End If

@@ -227,8 +227,7 @@ Public Class RunPackoutReportEVRETONewCombined
         If CBool(GetCurrentColumnValue("FillByWeight")) Then
             _rejectTrays = ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, CInt(GetCurrentColumnValue("PackrunId")))
             Dim actualSumKgs = rows.Sum(Function(x) x.NzDec("PackedWeight"))
-            _rejectTces = rows.GroupBy(Function(x) x.NzInt("PackrunId")).
-                Sum(Function(pg) pg.Sum(Function(x) x.NzDec("PackedWeight")) / ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, pg.Key))
+            _rejectTces = ReportHelper.WeightFilledTces(_sysArgs, rows)
 
             lblTCEsdetail.Text = Format(_rejectTces, "#,0.00")
             lblKgsDetail.Text = Format(actualSumKgs, "#,0.00")
@@ -312,8 +311,7 @@ Public Class RunPackoutReportEVRETONewCombined
             If CBool(ggr(0)("FillByWeight")) Then
                 _rejectTrays = ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, CInt(GetCurrentColumnValue("PackrunId")))
                 Dim sumOfGradeKgs = ggr.Sum(Function(x) x.NzDec("PackedWeight"))
-                Dim tces = ggr.GroupBy(Function(x) x.NzInt("PackrunId")).
-                    Sum(Function(pg) pg.Sum(Function(x) x.NzDec("PackedWeight")) / ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, pg.Key))
+                Dim tces = ReportHelper.WeightFilledTces(_sysArgs, ggr)
 
                 totalTCEs += tces
                 totalKGs += sumOfGradeKgs
@@ -374,8 +372,7 @@ Public Class RunPackoutReportEVRETONewCombined
                 Dim sumOfGradeKgs = items.Sum(Function(x) x.NzDec("PackedWeight"))
                 If CBool(items(0)("FillByWeight")) Then
                     ' Each packrun's kilograms are divided by that packrun's own tray weight.
-                    totalMarketableTces += items.GroupBy(Function(x) x.NzInt("PackrunId")).
-                        Sum(Function(pg) pg.Sum(Function(x) x.NzDec("PackedWeight")) / ReportHelper.GetDalvatroPackoutProductWeight(_sysArgs, pg.Key))
+                    totalMarketableTces += ReportHelper.WeightFilledTces(_sysArgs, items)
                 Else
                     totalMarketableTces += items.Sum(Function(row As DataRow) row.NzDec("ProductTCEs"))
                 End If

@@ -40,11 +40,9 @@ Partial Public Class RunPackoutReportEvtaLia
         ' With an empty table nothing is assigned, and the cells keep the designer text.
         If dt.Rows.Count Then
             Dim newDT = From row In dt
-                        Where row("GradeCode") = currentGrade AndAlso row("ProductSizeCode") = currentSize AndAlso (IsDBNull(row("IsWaste")) OrElse Not CBool(row("IsWaste")))
+                        Where row("GradeCode") = currentGrade AndAlso row("ProductSizeCode") = currentSize AndAlso Not row.NzBool("IsWaste")
 
-            Dim totalTotal As Decimal = (From dr In dt Where dr("GradeCode") = currentGrade AndAlso (IsDBNull(dr("IsWaste")) OrElse Not CBool(dr("IsWaste"))) AndAlso dr("ProductSizeCode") <> "BIN").Sum(Function(dr) dr.NzDec("PackedWeight"))
-            Dim totalMinSize As String = CStr((From dr In dt Where dr("GradeCode") = currentGrade AndAlso (IsDBNull(dr("IsWaste")) OrElse Not CBool(dr("IsWaste"))) AndAlso dr("ProductSizeCode") <> "BIN").Min(Function(dr) dr("ProductSizeCode")))
-            Dim totalMaxSize As String = CStr((From dr In dt Where dr("GradeCode") = currentGrade AndAlso (IsDBNull(dr("IsWaste")) OrElse Not CBool(dr("IsWaste"))) AndAlso dr("ProductSizeCode") <> "BIN").Max(Function(dr) dr("ProductSizeCode")))
+            Dim totalTotal As Decimal = (From dr In dt Where dr("GradeCode") = currentGrade AndAlso Not dr.NzBool("IsWaste") AndAlso dr("ProductSizeCode") <> "BIN").Sum(Function(dr) dr.NzDec("PackedWeight"))
 
             If newDT.Count Then
                 Dim dataFiltered As EnumerableRowCollection(Of DataRow) = newDT.CopyToDataTable.AsEnumerable()
@@ -107,19 +105,16 @@ Partial Public Class RunPackoutReportEvtaLia
                 If CType(GetCurrentColumnValue("IsWaste"), Boolean) = True Then
                     XrTableCell7.ForeColor = Color.White
                     XrTableCell1.ForeColor = Color.White
-                    XrTableCell8.Text = Format((From dr In dt Where dr("GradeCode") = currentGrade AndAlso Not IsDBNull(dr("IsWaste")) AndAlso CBool(dr("IsWaste"))).Sum(Function(y) y.NzDec("PackedWeight")), "#,0.00")
+                    XrTableCell8.Text = Format((From dr In dt Where dr("GradeCode") = currentGrade AndAlso dr.NzBool("IsWaste")).Sum(Function(y) y.NzDec("PackedWeight")), "#,0.00")
 
                 Else
                     XrTableCell7.ForeColor = Color.Black 'The Default from Designer
                     XrTableCell1.ForeColor = Color.Black 'The Default from Designer
-                    XrTableCell8.Text = Format((From dr In dt Where dr("GradeCode") = currentGrade AndAlso (IsDBNull(dr("IsWaste")) OrElse Not CBool(dr("IsWaste")))).Sum(Function(s) s.NzDec("TCEs")), "#,0.00")
+                    XrTableCell8.Text = Format((From dr In dt Where dr("GradeCode") = currentGrade AndAlso Not dr.NzBool("IsWaste")).Sum(Function(s) s.NzDec("TCEs")), "#,0.00")
                 End If
-                Dim nonWasteRows = From row In dt
-                                   Where row("GradeCode") = currentGrade AndAlso row("ProductSizeCode") = currentSize AndAlso (IsDBNull(row("IsWaste")) OrElse Not CBool(row("IsWaste")))
-
                 ' Packed quantity counts only non-waste rows of the same grade and size, whatever
                 ' the IsWaste branch above did.
-                XrTableCell7.Text = nonWasteRows.Sum(Function(y) CType(y("PackedQuantity"), Integer))
+                XrTableCell7.Text = dataFiltered.Sum(Function(y) CType(y("PackedQuantity"), Integer))
 
             End If
         End If
@@ -268,11 +263,11 @@ Partial Public Class RunPackoutReportEvtaLia
         ' with GroupHeader4.
         If CType(GetCurrentColumnValue("IsWaste"), Boolean) = True Then
             XrTableCell2.ForeColor = Color.White
-            data = From x In DirectCast(DataSource, DataTable) Where Not IsDBNull(x("isWaste")) AndAlso CBool(x("isWaste"))
+            data = From x In DirectCast(DataSource, DataTable) Where x.NzBool("isWaste")
             XrTableCell29.Text = Format(data.Sum(Function(x) x.NzDec("PackedWeight")), "#,0.00")
         Else
             XrTableCell2.ForeColor = Color.Black
-            data = From x In DirectCast(DataSource, DataTable) Where IsDBNull(x("isWaste")) OrElse Not CBool(x("isWaste"))
+            data = From x In DirectCast(DataSource, DataTable) Where Not x.NzBool("isWaste")
             XrTableCell29.Text = Format(data.Sum(Function(x) x.NzDec("TCEs")), "#,0.00")
         End If
     End Sub

@@ -73,8 +73,7 @@ Partial Public Class RunPackoutReportVelralinCombined
 
         Dim packoutReportData = New vw_RunPackoutSummaryReport(_sysArgs, Nothing).ListAsDataTable(packoutFilter)
         ' An empty result keeps the view's columns with no rows.
-        Dim packoutRows = (From x In packoutReportData Order By x("Tag")).ToList
-        _packoutReportDt = If(packoutRows.Count > 0, packoutRows.CopyToDataTable, packoutReportData.Clone)
+        _packoutReportDt = (From x In packoutReportData Order By x("Tag")).CopyToDataTableElseClone
 
         _batchCodes = (From row In _packoutReportDt Select row.NzStr("BatchCode")).Distinct.ToList
 

@@ -697,11 +697,8 @@ Public MustInherit Class BaseDapperBusinessObject(Of TKey, TModel As BaseDapperE
                 Me.Broadcast(IObjectEvents.zalbeRexAction.ssItemDeleted, id)
             End If
 
-        Catch ex As Global.System.Data.SqlClient.SqlException
-            If ex.Number = 547 Then
-                Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
-            End If
-            Return New MethodResult("Error Deleting '" & Me.TableName & "' Record: " & ex.Message, ex)
+        Catch ex As Global.System.Data.SqlClient.SqlException When ex.Number = 547
+            Return New MethodResult(CoreApplication.CreateForeignKeyConstraintErrorMessage(ex.Message), ex)
         Catch ex As Exception
             Return New MethodResult("Error Deleting '" & Me.TableName & "' Record: " & ex.Message, ex)
         End Try

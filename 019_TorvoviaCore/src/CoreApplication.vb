@@ -1300,13 +1300,12 @@ Partial Public Class CoreApplication
 
     Public Sub CollectLDAPUsersForLDAPGroup(groupSamAccountName As String, ByRef userPrincipals As List(Of Principal), ByRef addedCount As Integer) Implements ISeltaRenApplication.CollectLDAPUsersForLDAPGroup
 
+        ' addedCount counts the users this call adds; a group that is not found adds none.
+        addedCount = 0
         Dim cntxt As PrincipalContext = GetDomainPrincipalContext(_LDAPGroupsPath)
         Dim grp As GroupPrincipal = GroupPrincipal.FindByIdentity(cntxt, groupSamAccountName)
         If Not grp Is Nothing Then
             Dim ps As PrincipalSearchResult(Of Principal) = grp.GetMembers
-            ' addedCount is reset only when the group is found. Otherwise it keeps the caller's
-            ' previous value.
-            addedCount = 0
             For Each prncpl As Principal In ps
                 If TypeOf prncpl Is UserPrincipal Then
                     With CType(prncpl, UserPrincipal)
@@ -1408,7 +1407,6 @@ Partial Public Class CoreApplication
                 If .LdapSamAccountName.Length > 0 Then
                     ' allPrincipals is shared across groups. A user in several groups is counted
                     ' only under the first group that contributes them.
-                    addedCount = 0
                     Call CollectLDAPUsersForLDAPGroup(.LdapSamAccountName, allPrincipals, addedCount)
                     If sRes.Length > 0 Then
                         sRes.Append(vbCrLf)

@@ -633,8 +633,7 @@ Partial Public NotInheritable Class Data
             Dim keyName As String
             Dim theDatabaseName As String
             Dim AppRegistryTable As String
-            Dim mySqlStr As String = "1.0"
-            Dim FirstTimeFlag As Boolean = False
+            Dim mySqlStr As String
 
             ' An empty or missing module name reads the database version under the key Version;
             ' every other module reads its ModVersion key.
@@ -692,36 +691,22 @@ Partial Public NotInheritable Class Data
                     sqlcmd.Parameters.AddWithValue("@KeyName", keyName)
 
                     ' use the old one to get the value
-                    Try
-                        ' The table name comes only from the fixed set in GetAppRegistryTableName;
-                        ' the branch and key names are parameters.
-                        sqlcmd.CommandText = String.Format("SELECT KeyValue FROM {0} WHERE (AppRegistryBranchName = @BranchName) AND (KeyName = @KeyName)" _
-                                                           , AppRegistryTable)
-                        mySqlStr = CStr(sqlcmd.ExecuteScalar)
-                        ' When no row matches, the registry is seeded with "1.0" below, so reading
-                        ' a missing version also writes to the database.
-                        If mySqlStr Is Nothing Then
-                            mySqlStr = "1.0"
-                            FirstTimeFlag = True
-                        Else
-                            Return mySqlStr
-                        End If
-
-                    Catch ex As Exception
-                        ' The table was found above, so a failure here is not a missing row;
-                        ' it is passed on to the caller.
-                        Throw
-
-                    End Try
-
-                    If FirstTimeFlag Then
-                        sqlcmd.CommandText = String.Format("INSERT INTO {0} (AppRegistryBranchName, KeyName, KeyValue) VALUES (@BranchName, @KeyName, '1.0')" _
-                                            , AppRegistryTable)
-                        sqlcmd.ExecuteNonQuery()
-                        Return "1.0"
-                    Else
-                        Return ""
+                    ' The table name comes only from the fixed set in GetAppRegistryTableName;
+                    ' the branch and key names are parameters. The table was found above, so a
+                    ' failure here is not a missing row; it is passed on to the caller.
+                    sqlcmd.CommandText = String.Format("SELECT KeyValue FROM {0} WHERE (AppRegistryBranchName = @BranchName) AND (KeyName = @KeyName)" _
+                                                       , AppRegistryTable)
+                    mySqlStr = CStr(sqlcmd.ExecuteScalar)
+                    If mySqlStr IsNot Nothing Then
+                        Return mySqlStr
                     End If
+
+                    ' When no row matches, the registry is seeded with "1.0", so reading a missing
+                    ' version also writes to the database.
+                    sqlcmd.CommandText = String.Format("INSERT INTO {0} (AppRegistryBranchName, KeyName, KeyValue) VALUES (@BranchName, @KeyName, '1.0')" _
+                                        , AppRegistryTable)
+                    sqlcmd.ExecuteNonQuery()
+                    Return "1.0"
 
                 End Using
 

@@ -43,20 +43,8 @@ Public Class LinqFilterHelperV2
         Return [Delegate].CreateDelegate(funcType, genericCreateFoo)
     End Function
 
-    Private Function GetRunTimeClass(Of T)() As Func(Of T)
-        Return CType(GetRunTimeClass(GetType(T)), Func(Of T))
-    End Function
     Public Function CreateFoo(Of T)() As Func(Of T, Boolean)
         Return CType(Activator.CreateInstance(SourceType), Func(Of T, Boolean))
-    End Function
-    Private Function GetRunTimeClass(itemType As Type) As Object
-        SourceType = itemType
-        ' pull the Create method for the type
-        Dim funcType = GetType(Func(Of ,)).MakeGenericType(itemType, GetType(Boolean))
-        Dim genericCreateFoo = GetType(LinqFilterHelperV2).GetMethod("CreateFoo",
-        BindingFlags.Instance Or BindingFlags.Public)
-        ' return a delegate
-        Return [Delegate].CreateDelegate(funcType, genericCreateFoo)
     End Function
 
     Private Function GetWhereExp(Of T)(fps As List(Of Interfaces.IFilterParameter), item As Object) As Expression
@@ -78,7 +66,7 @@ Public Class LinqFilterHelperV2
                 If TypeOf (fp.FieldValue) Is IList Then
                     exp = GetIListExpression(fp, itemType, e)
                 Else
-                    exp = GetOperatorSpecificExpression(fp, itemType, Expression.Property(e, itemType.GetProperty(fp.FieldName, BindingFlags.IgnoreCase Or BindingFlags.Instance Or BindingFlags.Public)))
+                    exp = GetOperatorSpecificExpression(fp, itemType, e)
                 End If
 
                 If Body Is Nothing Then
@@ -118,7 +106,7 @@ Public Class LinqFilterHelperV2
         Return inexp
     End Function
 
-    Private Function GetOperatorSpecificExpression(ByVal fp As Interfaces.IFilterParameter, itemType As Type, prop As Expression) As Expression
+    Private Function GetOperatorSpecificExpression(ByVal fp As Interfaces.IFilterParameter, itemType As Type, pe As ParameterExpression) As Expression
         'local variables
         Dim flag As Boolean = True
         Dim pi As PropertyInfo = Nothing
@@ -127,6 +115,8 @@ Public Class LinqFilterHelperV2
         Dim Helper As ITypeHelper
         'actions
         pi = itemType.GetProperty(fp.FieldName, BindingFlags.IgnoreCase Or BindingFlags.Instance Or BindingFlags.Public)
+        ' The left side of the comparison: the parameter's property.
+        Dim prop As Expression = Expression.Property(pe, pi)
         Helper = GetTypeHelper(pi.PropertyType)
         ' IsNull takes precedence: FieldValue and ArithmeticOperator are ignored, and the property
         ' is compared with its type's default. An Integer property is compared with 0, a String

@@ -83,7 +83,7 @@ Namespace Logging
         Public Shared Function FormatTimeSpan(ts As TimeSpan) As String
 
             If ts.TotalHours > 1 Then
-                Return ts.Hours.ToString & " hours " & ts.Minutes.ToString & " mins " & ts.Seconds.ToString & "." & ts.Milliseconds.ToString("000") & " seconds"
+                Return Math.Floor(ts.TotalHours).ToString & " hours " & ts.Minutes.ToString & " mins " & ts.Seconds.ToString & "." & ts.Milliseconds.ToString("000") & " seconds"
             End If
 
             ' Example: 90 seconds gives Minutes 1, then 90 - 60 = 30, so "1 mins 30 seconds".

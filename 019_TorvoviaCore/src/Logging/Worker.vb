@@ -137,9 +137,9 @@ Public Class Worker
             WriteMessage("Error in CommitObjectEvents: " & ex.Message & vbCrLf & ex.StackTrace)
         End Try
 
-        ' Requires the job or the catch above to have set WorkResult; otherwise ToString throws
-        ' here.
-        WriteMessage("Result = " & mJob.WorkResult.ToString())
+        ' The job or the catch above normally sets WorkResult; if it is unset, "Nothing" is
+        ' written instead.
+        WriteMessage("Result = " & If(mJob.WorkResult Is Nothing, "Nothing", mJob.WorkResult.ToString()))
         ' Stopping before saving fixes the total execution time. mJob must still be set during
         ' SaveLog so the flag reflects the result.
         StopLogging()
@@ -194,9 +194,9 @@ Public Class Worker
     Private Sub mJob_WriteLogMessage(message As String) Handles mJob.WriteLogMessage
         If Not LoggingMode.Equals(LoggingModeIndex.Off) Then
             Me.WriteMessage(message)
-            ' The message is used as the format string with MessageFormat as argument {0}, so
-            ' braces in a message are format syntax.
-            RaiseEvent LogChanged(String.Format(message, Log.MessageFormat))
+            ' MessageFormat is the format string ({0} time, {1} message), so braces in a message
+            ' are plain text.
+            RaiseEvent LogChanged(String.Format(Log.MessageFormat, DateTime.Now, message))
         End If
     End Sub
 

@@ -591,6 +591,7 @@ Partial Public Class MapLayerType
                 If myObj.OpenRecord(pkId).Result <> IMethodResult.MethodResultStatus.Successful Then
                     myObj.AddNew()
                 End If
+                myObj.MapLayerTypeDescription = row.Item(1).ToString()
 
                 result = myObj.SaveRecord(broadCastEvents)
 
@@ -721,6 +722,8 @@ Partial Public Class MapLayerType
 
         Catch ex As Exception
             Throw ex
+        Finally
+            cmd.Dispose()
         End Try
     End Function
 

@@ -706,6 +706,14 @@ Partial Public Class MapProvider
                 If t.OpenRecord(dataRowId).Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then
                     t.AddNew()
                 End If
+                t.MapProviderCode = datRow("Code").ToString()
+                t.MapProviderDescription = datRow("Description").ToString()
+                t.ApiKey = datRow("APIKey").ToString()
+                ' An untouched check box in a new grid row is DBNull; the record then keeps its
+                ' default of active.
+                If Not IsDBNull(datRow("Active")) Then t.Active = CBool(datRow("Active"))
+                t.DiskCacheFolder = datRow("Disk Cache Folder").ToString()
+                t.Attribution = datRow("Attribution").ToString()
                 Dim r As Interfaces.IMethodResult = t.SaveRecord(broadCastEvents)
                 ' A failed row does not stop the loop. Every row is tried and all error messages
                 ' are returned together.
@@ -807,6 +815,8 @@ Partial Public Class MapProvider
             Return lst
         Catch ex As Exception
             Throw ex
+        Finally
+            cmd.Dispose()
         End Try
     End Function
 

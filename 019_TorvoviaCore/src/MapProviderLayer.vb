@@ -680,6 +680,12 @@ Partial Public Class MapProviderLayer
                     o.AddNew()
                 End If
 
+                ' Copies the row's values into the object; columns are matched by the aliases
+                ' used in FetchList.
+                o.LayerDescription = datRw("Layer Description").ToString()
+                o.UrlFormatString = datRw("URLFormat String").ToString()
+                If Not IsDBNull(datRw("Deleted Date")) Then o.DeletedDate = datRw("Deleted Date")
+
                 ' A failing row does not stop the loop. Every error is collected, and the method
                 ' returns False if any row failed.
                 Dim rsltMsg As IMethodResult = o.SaveRecord(broadCastEvents)
@@ -794,20 +800,21 @@ Partial Public Class MapProviderLayer
         ' object sharing this transaction.
         Dim sSQL As String = String.Format("SELECT * FROM {0}{1}", Me.TABLE_NAME, sWhere)
 
-        Dim cmd As DbCommand = FilterArgsToDbCommand(SysArgs, sSQL, filterArgs)
+        Using cmd As DbCommand = FilterArgsToDbCommand(SysArgs, sSQL, filterArgs)
 
-        Try
-            Using rdr As DbDataReader = Data.ExecuteReader(SysArgs, mDbTransaction, cmd)
-                While rdr.Read
-                    Dim o As New MapProviderLayer(SysArgs, mDbTransaction)
-                    o.OpenRecordByDataReaderRow(rdr)
-                    lst.Add(o)
-                End While
-            End Using
-            Return lst
-        Catch ex As Exception
-            Throw ex
-        End Try
+            Try
+                Using rdr As DbDataReader = Data.ExecuteReader(SysArgs, mDbTransaction, cmd)
+                    While rdr.Read
+                        Dim o As New MapProviderLayer(SysArgs, mDbTransaction)
+                        o.OpenRecordByDataReaderRow(rdr)
+                        lst.Add(o)
+                    End While
+                End Using
+                Return lst
+            Catch ex As Exception
+                Throw ex
+            End Try
+        End Using
     End Function
 
     ''' <summary>

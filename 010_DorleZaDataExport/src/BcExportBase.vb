@@ -93,7 +93,7 @@ Public Class BcExportBase
             End Using
             End Using
         Catch ex As Exception
-            Return New MethodResult(IMethodResult.MethodResultStatus.Failed, ex)
+            Return New MethodResult(ex)
         End Try
         Return New MethodResult(IMethodResult.MethodResultStatus.SuccessFul)
 

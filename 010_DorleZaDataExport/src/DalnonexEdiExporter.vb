@@ -309,7 +309,7 @@ Public Class DalnonexEdiExporter
                 .SendMailMessage()
             End With
         Catch ex As Exception
-            Return New MethodResult(IMethodResult.MethodResultStatus.Failure, ex)
+            Return New MethodResult(ex)
         End Try
 
         Return New MethodResult(IMethodResult.MethodResultStatus.Success)

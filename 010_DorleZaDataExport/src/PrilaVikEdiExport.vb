@@ -175,7 +175,7 @@ Public Class PrilaVikEdiExport
             email.AddAttachment(New Tuple(Of Stream, String, String)(attachment, _fileName, "text/plain"))
             email.SendMailMessage()
         Catch ex As Exception
-            Return New MethodResult(IMethodResult.MethodResultStatus.Failure, ex)
+            Return New MethodResult(ex)
         End Try
 
         Return New MethodResult(IMethodResult.MethodResultStatus.Success)

@@ -629,7 +629,7 @@ Public Class LabelGenerator
         Catch mrex As MethodResultException
             Return mrex.MethodResult
         Catch ex As Exception
-            Return New MethodResult(10, ex)
+            Return New MethodResult(ex)
         End Try
     End Function
 
@@ -724,7 +724,7 @@ Public Class LabelGenerator
 
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
         Catch ex As Exception
-            Return New MethodResult(10, ex)
+            Return New MethodResult(ex)
         End Try
 
     End Function
@@ -817,7 +817,7 @@ Public Class LabelGenerator
 
             Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
         Catch ex As Exception
-            Return New MethodResult(10, ex)
+            Return New MethodResult(ex)
         End Try
 
     End Function

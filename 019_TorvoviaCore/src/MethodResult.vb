@@ -65,8 +65,8 @@ Public Class MethodResult
 
   Sub New(ByVal errorMessage As String, ex As Exception)
     Me.Result = IMethodResult.MethodResultStatus.ErrorApp
-    Me.ErrorMessage = errorMessage
     Me.Exception = ex
+    Me.ErrorMessage = errorMessage
   End Sub
 
 #Region "IMethodResult"

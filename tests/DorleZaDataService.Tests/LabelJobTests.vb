@@ -158,7 +158,7 @@ Partial Public Class HostedServiceTests
             Assert.Equal(2, printed.Split({$"Packrun {run.DescriptionField}"}, StringSplitOptions.None).Length - 1)
 
             Assert.False(_host.Service.PrintInnerLabels(CInt(area.ID), CInt(NewPackJob().ID), 1, True, errMsg))
-            Assert.StartsWith("System.Exception: Unable to open Label Type record:", errMsg)
+            Assert.StartsWith("Unable to open Label Type record:", errMsg)
         Finally
             IO.Directory.Delete(inner, True)
         End Try

@@ -89,6 +89,7 @@ Namespace Metrics
                         .SaveRecord(False)
                     Next
                 End With
+                ItemsReset()
             End If
         End Sub
 

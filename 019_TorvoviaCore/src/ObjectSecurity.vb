@@ -451,38 +451,39 @@ Partial Public Class ObjectSecurity
 
                 Try
 
-                    Dim dbCmnd As DbCommand = Me.SaveRecordDbCommandCreate(Me.mDb, mbIsNew)
+                    Using dbCmnd As DbCommand = Me.SaveRecordDbCommandCreate(Me.mDb, mbIsNew)
 
-                    ' The update's WHERE also matches ConcurTimeStamp, so zero rows means
-                    ' someone else saved first. The caller has to reopen the record before
-                    ' saving again.
-                    If Data.ExecuteNonQuery(mSysArgs, mDbTransaction, dbCmnd) = 0 Then
-                        Me.ReOpenRequired = True
-                        Return New MethodResult(IMethodResult.MethodResultStatus.FailConcurrencyOld)
-                    End If
+                        ' The update's WHERE also matches ConcurTimeStamp, so zero rows means
+                        ' someone else saved first. The caller has to reopen the record before
+                        ' saving again.
+                        If Data.ExecuteNonQuery(mSysArgs, mDbTransaction, dbCmnd) = 0 Then
+                            Me.ReOpenRequired = True
+                            Return New MethodResult(IMethodResult.MethodResultStatus.FailConcurrencyOld)
+                        End If
 
-                    If mbIsNew Then
-                        ' ReturnId is read only for inserts; an update already knows its id.
-                        mDataRow("ObjectSecurityId") = CInt(mDb.GetParameterValue(dbCmnd, "ReturnId"))
-                    End If
+                        If mbIsNew Then
+                            ' ReturnId is read only for inserts; an update already knows its id.
+                            mDataRow("ObjectSecurityId") = CInt(mDb.GetParameterValue(dbCmnd, "ReturnId"))
+                        End If
 
-                    ' The new stamp is kept so the next update's WHERE matches the stored row.
-                    mDataRow("ConcurTimeStamp") = mDb.GetParameterValue(dbCmnd, "ConcurTimeStamp")
+                        ' The new stamp is kept so the next update's WHERE matches the stored row.
+                        mDataRow("ConcurTimeStamp") = mDb.GetParameterValue(dbCmnd, "ConcurTimeStamp")
 
 
-                    ' The audit is written before AcceptChanges, while the row still holds its
-                    ' pending changes.
-                    Me.SaveRecordAudit(rs)
-                    mDataRow.AcceptChanges()
+                        ' The audit is written before AcceptChanges, while the row still holds its
+                        ' pending changes.
+                        Me.SaveRecordAudit(rs)
+                        mDataRow.AcceptChanges()
 
-                    If broadCastEvents Then
-                        Me.Broadcast(rs, Me.ID)
-                    End If
+                        If broadCastEvents Then
+                            Me.Broadcast(rs, Me.ID)
+                        End If
 
-                    ' Later updates key on OldId, so it has to follow the saved id.
-                    Me.OldId = Me.ID
-                    mbIsNew = False
-                    saveMethodResult.Result = IMethodResult.MethodResultStatus.Success
+                        ' Later updates key on OldId, so it has to follow the saved id.
+                        Me.OldId = Me.ID
+                        mbIsNew = False
+                        saveMethodResult.Result = IMethodResult.MethodResultStatus.Success
+                    End Using
 
                 Catch ex As Exception
                     ' Exceptions become an error result and are not rethrown.

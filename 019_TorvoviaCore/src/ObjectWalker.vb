@@ -248,6 +248,7 @@ Public Class ObjectWalker
                 WalkChildren(uiObject, uiTranslateableControl.ChildControlsProperty, inheritingName)
                 Trace.WriteLine("*** Ending Trace for Type [" & WriteTraceForTypeName & "]: ")
                 TraceWriteOn = False
+                Return
             Else
                 If TraceWriteOn Then
                     Trace.WriteLine(vbTab & uiObject.GetType().ToString & " Name=[" & uiObject.Name & "] TextProperty=" & uiTranslateableControl.TextProperty)
@@ -262,7 +263,7 @@ Public Class ObjectWalker
     ''' the control tree.
     ''' </summary>
     Private Sub WalkComponents(uiObject As Object, myFieldInfos() As System.Reflection.FieldInfo, inheritingName As String)
-        For i As Integer = 0 To UBound(myFieldInfos) - 1
+        For i As Integer = 0 To UBound(myFieldInfos)
             Dim fieldInfo As FieldInfo = myFieldInfos(i)
             If fieldInfo.ReflectedType.IsClass Then
                 Select Case fieldInfo.Name
@@ -810,7 +811,7 @@ Public Class ObjectWalker
     ''' </summary>
     Private Function FindControlInComponents(myFieldInfos() As System.Reflection.FieldInfo, uiObject As Object, objSecurityNode As IObjectSecurityNode, userControlName As String) As Object
         Dim result As Object = Nothing
-        For i As Integer = 0 To UBound(myFieldInfos) - 1
+        For i As Integer = 0 To UBound(myFieldInfos)
             Dim fieldInfo As FieldInfo = myFieldInfos(i)
             If fieldInfo.ReflectedType.IsClass Then
                 Select Case fieldInfo.Name

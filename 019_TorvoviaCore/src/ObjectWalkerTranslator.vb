@@ -138,9 +138,15 @@ Public Class ObjectWalkerTranslator
         If Enabled AndAlso uiObject IsNot Nothing Then
             Dim translation As String = GetTextTranslation(controlText)
 
-            ' With IgnoreMnemonics on, the translation is compared against the original text.
-            ' So a caption with no entry is still rewritten when stripping changed it, e.g.
-            ' "&File" becomes "File" and "Name :" becomes "Name:".
+            ' With IgnoreMnemonics on, a result equal to the stripped text means no entry was
+            ' found, so the original text is kept, e.g. "&File" stays "&File".
+            Dim strippedText As String = controlText
+            If IgnoreMnemonics AndAlso Not String.IsNullOrEmpty(strippedText) Then
+                strippedText = RemoveAmpersand(strippedText)
+                If RemoveTrailingSemiColin(strippedText) Then strippedText &= ":"
+            End If
+            If translation = strippedText Then translation = controlText
+
             If IsCaseSensitive Then
                 If controlText <> translation Then oInfo.PropertyStringValue = translation
             Else
@@ -196,7 +202,7 @@ Public Class ObjectWalkerTranslator
 
                 Try
                     Dim convertedMessageString As String = Util.ConvertPascalCase(messageString)
-                    Dim convertedFindText As String = Util.ConvertPascalCase(item.FindText)
+                    Dim convertedFindText As String = Text.RegularExpressions.Regex.Escape(Util.ConvertPascalCase(item.FindText))
                     Dim convertedReplaceText As String = item.ReplaceText
                     Dim replaceString = Text.RegularExpressions.Regex.Replace(convertedMessageString, $"\b{convertedFindText}\b", convertedReplaceText, Text.RegularExpressions.RegexOptions.IgnoreCase)
                     ' A message without spaces has all spaces removed from the result, so it

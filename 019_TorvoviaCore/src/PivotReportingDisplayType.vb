@@ -376,6 +376,7 @@ Partial Public Class PivotReportingDisplayType
         If displayType.OpenRecord(pivotReportingDisplayTypeId).Result <> IMethodResult.MethodResultStatus.Successful Then
           displayType.AddNew()
         End If
+        displayType.PivotReportingDisplayTypeName = row("Name").ToString()
         Dim methodResult As IMethodResult = displayType.SaveRecord(broadCastEvents)
         ' A failed row does not stop the loop. Its message is collected and the remaining rows
         ' are still saved, so a False return can follow partial success.
@@ -397,7 +398,7 @@ Partial Public Class PivotReportingDisplayType
   End Function
 
   Public Function ListAsDataTable() As DataTable
-    Return ListAsDataTable(New AppUserType.FilterArguments)
+    Return ListAsDataTable(New PivotReportingDisplayType.FilterArguments)
   End Function
 
   Public Function ListAsDataTable(ByVal filterArgs As IFilterArguments) As DataTable
@@ -452,21 +453,22 @@ Partial Public Class PivotReportingDisplayType
     ' row.
     Dim sql As String = String.Format("SELECT * FROM {0}{1}", TABLE_NAME, whereClause)
 
-    Dim dbCmd As DbCommand = FilterArgsToDbCommand(SysArgs, sql, filterArgs)
-    Try
-      Using dr As DbDataReader = Data.ExecuteReader(SysArgs, mDbTransaction, dbCmd)
-        While dr.Read
-          ' Each row gets its own instance that shares this object's transaction, so the records
-          ' see uncommitted changes made in it.
-          Dim displayType As PivotReportingDisplayType = New PivotReportingDisplayType(SysArgs, mDbTransaction)
-          displayType.OpenRecordByDataReaderRow(dr)
-          listOfTypes.Add(displayType)
-        End While
-      End Using
-      Return listOfTypes
-    Catch ex As Exception
-      Throw ex
-    End Try
+    Using dbCmd As DbCommand = FilterArgsToDbCommand(SysArgs, sql, filterArgs)
+      Try
+        Using dr As DbDataReader = Data.ExecuteReader(SysArgs, mDbTransaction, dbCmd)
+          While dr.Read
+            ' Each row gets its own instance that shares this object's transaction, so the records
+            ' see uncommitted changes made in it.
+            Dim displayType As PivotReportingDisplayType = New PivotReportingDisplayType(SysArgs, mDbTransaction)
+            displayType.OpenRecordByDataReaderRow(dr)
+            listOfTypes.Add(displayType)
+          End While
+        End Using
+        Return listOfTypes
+      Catch ex As Exception
+        Throw ex
+      End Try
+    End Using
   End Function
 
   Public Overrides ReadOnly Property TableName() As String

@@ -656,8 +656,7 @@ Partial Public Class PivotReportingTemplate
          .ControlTypeName = "TextEdit",
          .IgnoreValue = String.Empty,
          .InitialValue = Me.AlternativeConnectionString,
-         .MaxLength = 128,
-         .ValidationMethod = ControlProperties.ValidationMethodIndex.Mandatory
+         .MaxLength = 128
         }
         oProperties.Add(oAlternativeConnectionString)
 
@@ -1103,7 +1102,7 @@ Partial Public Class PivotReportingTemplate
             If oTemplate.AppUserId = 0 Then 'Master Template
                 Dim intChildCount = oTemplate.RecordCountByMasterTemplateId(CInt(value))
                 If intChildCount > 0 Then
-                    objResult.ErrorMessage &= "There are " & intChildCount.ToString & " user templates linked to this master template." & vbNewLine
+                    sSummaryWarningMsg.Append("There are " & intChildCount.ToString & " user templates linked to this master template." & vbNewLine)
                 End If
             End If
         Else
@@ -1318,7 +1317,7 @@ Partial Public Class PivotReportingTemplate
         End If
 
 
-        orderBySQL = LIST_SQL_ORDER_BY
+        If String.IsNullOrEmpty(orderBySQL) Then orderBySQL = LIST_SQL_ORDER_BY
 
         'Restrict List from other user templates
         If Not SysArgs.IsSuperAdminUser AndAlso Not SysArgs.IsAdminUser Then
@@ -1346,19 +1345,20 @@ Partial Public Class PivotReportingTemplate
         Dim oPivotReportingTemplate As PivotReportingTemplate
         Dim strWhereClause As String = CreateWhereFromArrayList(filterArgs)
         Dim sql As String = $"SELECT * FROM {TABLE_NAME}{strWhereClause}"
-        Dim dbCmd As System.Data.Common.DbCommand = Me.FilterArgsToDbCommand(SysArgs, sql, filterArgs)
-        Try
-            Using dr As Common.DbDataReader = Data.ExecuteReader(Me.SysArgs, Me.mDbTransaction, dbCmd)
-                While dr.Read
-                    oPivotReportingTemplate = New PivotReportingTemplate(Me.SysArgs, mDbTransaction)
-                    oPivotReportingTemplate.OpenRecordByDataReaderRow(dr)
-                    oList.Add(oPivotReportingTemplate)
-                End While
-            End Using
-            Return oList
-        Catch ex As Exception
-            Throw ex
-        End Try
+        Using dbCmd As System.Data.Common.DbCommand = Me.FilterArgsToDbCommand(SysArgs, sql, filterArgs)
+            Try
+                Using dr As Common.DbDataReader = Data.ExecuteReader(Me.SysArgs, Me.mDbTransaction, dbCmd)
+                    While dr.Read
+                        oPivotReportingTemplate = New PivotReportingTemplate(Me.SysArgs, mDbTransaction)
+                        oPivotReportingTemplate.OpenRecordByDataReaderRow(dr)
+                        oList.Add(oPivotReportingTemplate)
+                    End While
+                End Using
+                Return oList
+            Catch ex As Exception
+                Throw ex
+            End Try
+        End Using
     End Function
 #End Region
 
@@ -2026,6 +2026,7 @@ Partial Public Class PivotReportingTemplate
                         Me.Title = CType(row(DISPLAY_FIELDNAME), String)
                         Me.AppUserId = 0
                     Case Else
+                        Me.SysArgs.ObjectEvents.CacheObjectTypeCommit()
                         Return result
                 End Select
 

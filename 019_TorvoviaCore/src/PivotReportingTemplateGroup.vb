@@ -473,6 +473,9 @@ Partial Public Class PivotReportingTemplateGroup
                 If x.OpenRecord(rowId).Result <> IMethodResult.MethodResultStatus.SuccessWasExpected Then
                     x.AddNew()
                 End If
+                x.GroupName = Convert.ToString(row("Group Name"))
+                x.GroupColour = Data.Nz(Of Integer)(row("Group Colour"), 0)
+                x.SortOrder = Data.Nz(Of Integer)(row("Sort Order"), 0)
                 Dim methResult As IMethodResult = x.SaveRecord(broadCastEvents)
                 If methResult.Result <> IMethodResult.MethodResultStatus.SuccessWasExpected Then
                     sbErrMsgs.AppendLine(methResult.ErrorMessage)

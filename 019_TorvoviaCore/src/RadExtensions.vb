@@ -177,7 +177,7 @@ Public Module RadExtensions
                 Case DbType.[Boolean]
                     strDataType = "bit"
                     ' Booleans print as 1 or 0 to match the bit type.
-                    strValue = CStr(IIf(CBool(param.Value), "1", "0"))
+                    strValue = If(IsDBNull(param.Value), "null", CStr(IIf(CBool(param.Value), "1", "0")))
 
                 Case DbType.Byte, DbType.Binary
                     ' The leading "--" turns the rest of the SET line into a SQL comment, so the
@@ -186,7 +186,7 @@ Public Module RadExtensions
 
                 Case DbType.DateTime
                     ' Precision is seconds, and milliseconds are dropped.
-                    strValue = "'" & CDate(param.Value).ToString("yyyy-MM-dd HH:mm:ss") & "'"
+                    strValue = If(IsDBNull(param.Value), "null", "'" & CDate(param.Value).ToString("yyyy-MM-dd HH:mm:ss") & "'")
 
                 Case DbType.Guid
                     strDataType = "uniqueidentifier"

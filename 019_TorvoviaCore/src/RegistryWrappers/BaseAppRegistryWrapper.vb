@@ -249,6 +249,9 @@ Public MustInherit Class BaseAppRegistryWrapper
       Return ifNull
     End If
     ' If several rows match, the first in sort order is used.
+    If IsDBNull(_readCacheView(0).Item(fieldName)) Then
+      Return ifNull
+    End If
     Return CStr(_readCacheView(0).Item(fieldName))
   End Function
 

@@ -277,16 +277,13 @@ Public Class ReportDataFactory
 
     Public Property FromErrorTime As Date
       Get
-        ' Here the derived from-parameter name is passed as the field key, with no separate key
-        ' argument. The AppLog and metrics From/To accessors pass the field name and the parameter
-        ' name separately. A value stored through one form is therefore looked up only by the same
-        ' form.
-        Return Me.GetFilterValue(Of Date)(ReportDataFactory.ErrorLogReportCriteriaArguments.ViewTableName, Me.GetFromParameterName(ReportDataFactory.ErrorLogReportCriteriaArguments.FieldNames.ErrorTime), EmptyDateValue)
+        ' The field name and the from-parameter name are passed separately, as in the AppLog and
+        ' metrics From/To accessors.
+        Return Me.GetFilterValue(Of Date)(ReportDataFactory.ErrorLogReportCriteriaArguments.ViewTableName, ReportDataFactory.ErrorLogReportCriteriaArguments.FieldNames.ErrorTime, Me.GetFromParameterName(ReportDataFactory.ErrorLogReportCriteriaArguments.FieldNames.ErrorTime), EmptyDateValue)
       End Get
       Set(value As Date)
-        ' This uses the same single derived key as the getter above, so setter and getter stay
-        ' paired.
-        Me.SetFilter(ReportDataFactory.ErrorLogReportCriteriaArguments.ViewTableName, Me.GetFromParameterName(ReportDataFactory.ErrorLogReportCriteriaArguments.FieldNames.ErrorTime), DbType.DateTime, value, ">=", "Error Time >= " & value.ToShortDateString())
+        ' The from-parameter name goes last as the key, which matches the getter's lookup.
+        Me.SetFilter(ReportDataFactory.ErrorLogReportCriteriaArguments.ViewTableName, ReportDataFactory.ErrorLogReportCriteriaArguments.FieldNames.ErrorTime, DbType.DateTime, value, ">=", "Error Time >= " & value.ToShortDateString(), Me.GetFromParameterName(ReportDataFactory.ErrorLogReportCriteriaArguments.FieldNames.ErrorTime))
       End Set
     End Property
 
@@ -294,11 +291,11 @@ Public Class ReportDataFactory
       Get
         ' This has the same key form as FromErrorTime; it returns EmptyDateValue when no upper
         ' bound is stored.
-        Return Me.GetFilterValue(Of Date)(ReportDataFactory.ErrorLogReportCriteriaArguments.ViewTableName, Me.GetToParameterName(ReportDataFactory.ErrorLogReportCriteriaArguments.FieldNames.ErrorTime), EmptyDateValue)
+        Return Me.GetFilterValue(Of Date)(ReportDataFactory.ErrorLogReportCriteriaArguments.ViewTableName, ReportDataFactory.ErrorLogReportCriteriaArguments.FieldNames.ErrorTime, Me.GetToParameterName(ReportDataFactory.ErrorLogReportCriteriaArguments.FieldNames.ErrorTime), EmptyDateValue)
       End Get
       Set(value As Date)
-        ' This uses the same single derived key as the getter above.
-        Me.SetFilter(ReportDataFactory.ErrorLogReportCriteriaArguments.ViewTableName, Me.GetToParameterName(ReportDataFactory.ErrorLogReportCriteriaArguments.FieldNames.ErrorTime), DbType.DateTime, value, "<=", "Error Time <= " & value.ToShortDateString())
+        ' The to-parameter name goes last as the key, which matches the getter's lookup.
+        Me.SetFilter(ReportDataFactory.ErrorLogReportCriteriaArguments.ViewTableName, ReportDataFactory.ErrorLogReportCriteriaArguments.FieldNames.ErrorTime, DbType.DateTime, value, "<=", "Error Time <= " & value.ToShortDateString(), Me.GetToParameterName(ReportDataFactory.ErrorLogReportCriteriaArguments.FieldNames.ErrorTime))
       End Set
     End Property
 

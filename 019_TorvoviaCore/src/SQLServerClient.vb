@@ -100,6 +100,7 @@ Partial Public NotInheritable Class Data
 
                     If useTransaction Then
                         UpdateTransaction = .BeginTransaction
+                        cmd.Transaction = UpdateTransaction
                     End If
 
                     ' The core database keeps its version in branch "Database" under key
@@ -117,9 +118,14 @@ Partial Public NotInheritable Class Data
                                    "DbUpdate", _
                                    "CommandTimeOut")
 
-                    ' Any failure reading or converting the setting keeps the 120-second default.
+                    ' Any failure reading or converting the setting keeps the 120-second default,
+                    ' and so does a missing setting (no row gives Nothing, which CInt turns into 0,
+                    ' meaning no timeout at all).
                     Try
-                        sqlCommandTimeOutSeconds = CInt(cmd.ExecuteScalar)
+                        Dim commandTimeOutValue As Object = cmd.ExecuteScalar
+                        If commandTimeOutValue IsNot Nothing AndAlso Not IsDBNull(commandTimeOutValue) Then
+                            sqlCommandTimeOutSeconds = CInt(commandTimeOutValue)
+                        End If
                     Catch
                         sqlCommandTimeOutSeconds = 120
                     End Try
@@ -132,9 +138,9 @@ Partial Public NotInheritable Class Data
                             MyLine = Trim(MyLine)
                             ' A marker line looks like "--v8.2". The version is everything from
                             ' the fourth character, so the marker must start the line. The match
-                            ' ignores case, and any line containing "--v" is taken as a marker.
+                            ' ignores case, and any line starting with "--v" is taken as a marker.
                             ' The line is then blanked so it never reaches a batch.
-                            If InStr(UCase(MyLine), UCase("--v"), CompareMethod.Text) > 0 Then
+                            If UCase(MyLine).StartsWith(UCase("--v")) Then
                                 LastVersion = Mid(MyLine, 4)
                                 MyLine = ""
                                 If Not String.IsNullOrEmpty(updateDbToVersion) Then
@@ -447,28 +453,21 @@ Partial Public NotInheritable Class Data
 
         Public Shared Function IsVersionIsGreaterThan(LineVersion As String, DatabaseVersion As String) As Boolean
             Dim strLineVer() As String = Split(LineVersion, ".")
-            Dim LineMajor As Integer = CInt(strLineVer(0))
-            Dim LineMinor As Integer = CInt(strLineVer(1))
 
             Dim strDatabaseVer() As String = Split(DatabaseVersion, ".")
-            Dim DatabaseMajor As Integer = CInt(strDatabaseVer(0))
-            Dim DatabaseMinor As Integer = CInt(strDatabaseVer(1))
 
-            If LineMajor > DatabaseMajor Then
-                Return True
-            ElseIf LineMajor = DatabaseMajor Then
-                If LineMinor > DatabaseMinor Then
+            For i As Integer = 0 To Math.Max(strLineVer.Length, strDatabaseVer.Length) - 1
+                Dim LinePart As Integer = If(i < strLineVer.Length, CInt(strLineVer(i)), 0)
+                Dim DatabasePart As Integer = If(i < strDatabaseVer.Length, CInt(strDatabaseVer(i)), 0)
+                If LinePart > DatabasePart Then
                     Return True
-                Else
+                ElseIf LinePart < DatabasePart Then
                     Return False
-                    'throw away lower and same versions. no need to run the
-                    'scripts because they shouldn't run again
                 End If
-            Else
-                Return False
-                'throw away lower and same versions. no need to run the
-                'scripts because they shouldn't run again
-            End If
+            Next
+            Return False
+            'throw away lower and same versions. no need to run the
+            'scripts because they shouldn't run again
         End Function
 
         Public Shared Sub CreateSqlDatabaseIfNoneExists(connectString As String, databaseName As String, installCore As Boolean)
@@ -520,8 +519,8 @@ Partial Public NotInheritable Class Data
 
                         Dim com As SqlClient.SqlCommand = .CreateCommand
 
-                        com.CommandText = String.Format("DBCC SHRINKDATABASE ({0})", _
-                                       DatabaseName)
+                        com.CommandText = String.Format("DBCC SHRINKDATABASE ([{0}])", _
+                                       Replace(DatabaseName, "]", "]]"))
 
                         com.ExecuteNonQuery()
 
@@ -628,8 +627,8 @@ Partial Public NotInheritable Class Data
         Public Shared Sub QueryToCSV(ConnectionString As String, CommandText As String, Filename As String)
             ' An existing file is overwritten.
             Dim MyStreamWriter As New StreamWriter(Filename, False)
-            Dim MySql As SqlCommand
-            Dim MyReader As SqlDataReader
+            Dim MySql As SqlCommand = Nothing
+            Dim MyReader As SqlDataReader = Nothing
             Dim LineString As New Text.StringBuilder
             Dim RowNumber As Integer = 0
             Dim Column As Integer
@@ -689,7 +688,9 @@ Partial Public NotInheritable Class Data
                                         LineString.Append(DblQuoteIt((String.Format("{0}", CType(MyReader.Item(Column), String).Replace("""", """"""))))) ' extra double quotes causes a single double quotes replacement
                                     End If
                                 Case "bit"
-                                    If CBool(MyReader.Item(Column)) = True Then
+                                    If MyReader.Item(Column).Equals(DBNull.Value) Then
+                                        LineString.Append("")
+                                    ElseIf CBool(MyReader.Item(Column)) = True Then
                                         LineString.Append("1")
                                     Else
                                         LineString.Append("0")
@@ -725,6 +726,7 @@ Partial Public NotInheritable Class Data
                 End If
 
                 MyReader.Close()
+                MySql.Connection.Dispose()
                 MySql.Dispose()
 
                 MyStreamWriter.Flush()
@@ -733,6 +735,8 @@ Partial Public NotInheritable Class Data
             Catch E As Exception
                 ' The partly written file stays on disk.
                 MyStreamWriter.Close()
+                If MyReader IsNot Nothing Then MyReader.Close()
+                If MySql IsNot Nothing AndAlso MySql.Connection IsNot Nothing Then MySql.Connection.Dispose()
 
                 Throw New SystemException("RowRef: " & RowInfo & vbCrLf & E.Message)
             End Try
@@ -835,7 +839,7 @@ Partial Public NotInheritable Class Data
 
 
                 'reset identity column so next ID written is #1
-                com.CommandText = "DBCC CHECKIDENT ( '" & destinationTableName & "', RESEED, 1 ) "
+                com.CommandText = "IF EXISTS (SELECT 1 FROM sys.columns WHERE object_id = OBJECT_ID(N'" & destinationTableName & "') AND is_identity = 1) DBCC CHECKIDENT ( '" & destinationTableName & "', RESEED, 1 ) "
                 com.ExecuteNonQuery()
 
 

@@ -1332,10 +1332,9 @@ Partial Public Class ScheduleTimeInterval
 	''' <returns>List of ScheduleTimeInterval objects</returns>
 	Public Function ListAsScheduleTimeIntervals() As List(Of ScheduleTimeInterval)
 
-		' This passes Nothing rather than a new FilterArguments, so this call does not supply
-		' the default deleted-date parameter that the FilterArguments constructor adds.
-		' ScheduleTimeIntervals() does supply it.
-		Return ListAsScheduleTimeIntervals(Nothing)
+		' A new FilterArguments supplies the default deleted-date parameter that its
+		' constructor adds, as ScheduleTimeIntervals() does.
+		Return ListAsScheduleTimeIntervals(New ScheduleTimeInterval.FilterArguments)
 
 	End Function
 

@@ -62,7 +62,7 @@ Partial Public Class SerialisableQueue(Of T)
         ' holds the oldest item. With MaxQueueSize 3 and Count 3, a fourth push links a fourth
         ' node, one pass drops the oldest, and Count stays 3.
         If Count >= Me.MaxQueueSize Then
-            Dim i = Count
+            Dim i = Count + 1
             ' The loop always runs at least once.
             Do
                 Dim t = _root
@@ -118,7 +118,7 @@ Partial Public Class SerialisableQueue(Of T)
         End Property
 
         Public Sub Reset() Implements IEnumerator.Reset
-            _current = _queue.Root
+            _current = Nothing
         End Sub
 
         ''' <summary>

@@ -36,4 +36,11 @@ Public Class SerialisableQueueNode(Of T)
         End If
     End Function
 
+    Public Overrides Function GetHashCode() As Integer
+        If _data Is Nothing Then
+            Return 0
+        End If
+        Return _data.GetHashCode()
+    End Function
+
 End Class

@@ -51,6 +51,7 @@ Public Class SerializedListHolder
         ' The name must match what WriteXml writes; if the attribute is absent, the value becomes
         ' Nothing.
         SearilizedListValue = reader.GetAttribute("SearilizedListValue")
+        reader.Skip()
     End Sub
 
     Public Sub WriteXml(ByVal writer As System.Xml.XmlWriter) Implements System.Xml.Serialization.IXmlSerializable.WriteXml

@@ -50,23 +50,25 @@ Public Class Services : Implements ISeltaRenServices
 End Class
 
 Public Class ServicesClient
+    Implements IDisposable
 
     Private _Client As ITorvoviaServices
+    Private _Factory As ChannelFactory(Of ITorvoviaServices)
 
     Private _EndPointAddress As EndpointAddress
 
     Public ReadOnly Property Client As ITorvoviaServices
         Get
-            ' The channel is built once per ServicesClient and then reused, but the wrappers
-            ' create a new ServicesClient for every call.
+            ' The channel is built once per ServicesClient and closed with its factory by Dispose;
+            ' the wrappers create and dispose a ServicesClient for every call.
             If _Client Is Nothing Then
                 Dim b As New WSHttpBinding
                 ' Replies over 200000 bytes are rejected by WCF, so large DataTable or DataSet
                 ' results fail instead of arriving.
                 b.MaxReceivedMessageSize = 200000
                 b.MaxBufferPoolSize = 200000
-                Dim channelFactory As New ChannelFactory(Of ITorvoviaServices)(b, _EndPointAddress)
-                _Client = channelFactory.CreateChannel
+                _Factory = New ChannelFactory(Of ITorvoviaServices)(b, _EndPointAddress)
+                _Client = _Factory.CreateChannel
             End If
             Return _Client
         End Get
@@ -75,6 +77,24 @@ Public Class ServicesClient
 
     Public Sub New(torvoviaServicesURL As Uri)
         _EndPointAddress = New EndpointAddress(torvoviaServicesURL)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CloseOrAbort(TryCast(_Client, ICommunicationObject))
+        CloseOrAbort(_Factory)
+        _Client = Nothing
+        _Factory = Nothing
+    End Sub
+
+    Private Shared Sub CloseOrAbort(obj As ICommunicationObject)
+        If obj Is Nothing Then Return
+        Try
+            If obj.State = CommunicationState.Faulted Then obj.Abort() Else obj.Close()
+        Catch ex As CommunicationException
+            obj.Abort()
+        Catch ex As TimeoutException
+            obj.Abort()
+        End Try
     End Sub
 
 End Class

@@ -8,7 +8,9 @@ Public Class ServicesDashboard : Implements ITorvoviaDashboardService
     Private _TorvoviaServicesUri As Uri
 
     Public Function GetDashboardActivity() As DataTable Implements ITorvoviaDashboardService.GetDashboardActivity
-        Return CreateServicesClient.Dashboard_GetActivity
+        Using c As ServicesClient = CreateServicesClient()
+            Return c.Client.Dashboard_GetActivity
+        End Using
     End Function
 
     ''' <summary>
@@ -16,24 +18,29 @@ Public Class ServicesDashboard : Implements ITorvoviaDashboardService
     ''' class does no caching of its own.
     ''' </summary>
     Public Function GetData(connectionName As String, statisticName As String, sqlQuery As String, expireAfterMinutes As Integer, ignoreCache As Boolean) As DataTable Implements ITorvoviaDashboardService.GetData
-        Return CreateServicesClient.Dashboard_GetData(connectionName, statisticName, sqlQuery, expireAfterMinutes, ignoreCache)
+        Using c As ServicesClient = CreateServicesClient()
+            Return c.Client.Dashboard_GetData(connectionName, statisticName, sqlQuery, expireAfterMinutes, ignoreCache)
+        End Using
     End Function
 
     Public Function GetStatisticData(connectionName As String) As DataTable Implements ITorvoviaDashboardService.GetStatisticData
-        Return CreateServicesClient.Dashboard_GetStatisticData(connectionName)
+        Using c As ServicesClient = CreateServicesClient()
+            Return c.Client.Dashboard_GetStatisticData(connectionName)
+        End Using
     End Function
 
     Public Function GetUsersData(connectionName As String) As DataTable Implements ITorvoviaDashboardService.GetUsersData
-        Return CreateServicesClient.Dashboard_GetUsersData(connectionName)
+        Using c As ServicesClient = CreateServicesClient()
+            Return c.Client.Dashboard_GetUsersData(connectionName)
+        End Using
     End Function
 
     ''' <summary>
-    ''' A new client, channel factory and channel are built on every call, so no connection state
-    ''' carries over between operations.
+    ''' A new client, channel factory and channel are built on every call and closed when it ends,
+    ''' so no connection state carries over between operations.
     ''' </summary>
-    Private Function CreateServicesClient() As ITorvoviaServices
-        Dim client = New ServicesClient(_TorvoviaServicesUri)
-        Return client.Client
+    Private Function CreateServicesClient() As ServicesClient
+        Return New ServicesClient(_TorvoviaServicesUri)
     End Function
 
     Public Sub New(torvoviaServicesUri As Uri)
@@ -44,7 +51,9 @@ Public Class ServicesDashboard : Implements ITorvoviaDashboardService
     ''' Forwards the reset to the remote service.
     ''' </summary>
     Public Sub CacheReset() Implements ITorvoviaDashboardService.CacheReset
-        CreateServicesClient.Dashboard_CacheReset()
+        Using c As ServicesClient = CreateServicesClient()
+            c.Client.Dashboard_CacheReset()
+        End Using
     End Sub
 
 End Class

@@ -8,21 +8,25 @@ Public Class ServicesSystem : Implements IRadServicesSystem
 
 
     Public Sub Recycle() Implements IRadServicesSystem.Recycle
-        CreateServicesClient.Recycle()
+        Using c As ServicesClient = CreateServicesClient()
+            c.Client.Recycle()
+        End Using
     End Sub
     ''' <summary>
     ''' The key is forwarded unchanged.
     ''' </summary>
     Public Function RequestSystemInfo(key As String) As DataSet Implements IRadServicesSystem.RequestSystemInfo
-        Return CreateServicesClient.RequestSystemInfo(key)
+        Using c As ServicesClient = CreateServicesClient()
+            Return c.Client.RequestSystemInfo(key)
+        End Using
     End Function
 
     ''' <summary>
-    ''' Each call builds a new client and channel, so Recycle and RequestSystemInfo never share one.
+    ''' Each call builds a new client and channel, closed when the call ends, so Recycle and
+    ''' RequestSystemInfo never share one.
     ''' </summary>
-    Private Function CreateServicesClient() As ITorvoviaServices
-        Dim client = New ServicesClient(_TorvoviaServicesUri)
-        Return client.Client
+    Private Function CreateServicesClient() As ServicesClient
+        Return New ServicesClient(_TorvoviaServicesUri)
     End Function
 
     Public Sub New(torvoviaServicesUri As Uri)

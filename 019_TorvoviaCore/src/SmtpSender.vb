@@ -250,7 +250,7 @@ Public Class SmtpSender
         Dim CcList As String = ""
         Dim BccList As String = ""
 
-        Dim Msg As MailMessage
+        Dim Msg As MailMessage = Nothing
 
         Try
 
@@ -345,6 +345,10 @@ Public Class SmtpSender
         Catch e As Exception
 
             RaiseEvent MailSend(False, "Error sending email '" & emailSubject.Trim & "' to " & DestList & ", Error: " & e.Message)
+
+        Finally
+            If Msg IsNot Nothing Then Msg.Dispose()
+            If mySmtpClient IsNot Nothing Then mySmtpClient.Dispose()
 
         End Try
 

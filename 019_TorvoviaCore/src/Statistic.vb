@@ -384,10 +384,10 @@ Partial Public Class Statistic
                 mDrillDownStatistic.AddNew()
             End If
             With mDrillDownStatistic
-                If Not (.ID Is Nothing And Not IsDBNull(Me.DrillDownStatisticId.Value)) AndAlso CType(.ID, Integer) = Me.DrillDownStatisticId.Value Then
+                If Me.DrillDownStatisticId.HasValue AndAlso .ID IsNot Nothing AndAlso CType(.ID, Integer) = Me.DrillDownStatisticId.Value Then
                     'The correct record is already loaded
                 Else
-                    If Me.DrillDownStatisticId = -1 Then
+                    If Not Me.DrillDownStatisticId.HasValue OrElse Me.DrillDownStatisticId.Value = -1 Then
                         'The default record is required
                         .AddNew()
                     Else
@@ -995,7 +995,7 @@ Partial Public Class Statistic
         Select Case filterArgs.OptionalStringArgument
             Case ""
                 optionalJoins = ""
-                sql = "SELECT [Core].[Statistic].StatisticId AS [ID], [Core].[Statistic].Title AS [Title], [Core].[Statistic].Description AS [Description], [Core].[Statistic].Version AS [Version], [Core].[Statistic].StatisticType AS [Type], [Core].[Statistic].Query AS [Query], [Core].[Statistic].DrillDownStatisticId, S1.Title AS [Drill Down], [Core].[Statistic].ExpiresAfterNMinutes AS [Service Refresh (mins)], [Core].[Statistic].ConcurTimeStamp AS [Concur Time Stamp] FROM [Core].[Statistic]  LEFT OUTER JOIN Core.[Statistic] S1 ON S1.[DrillDownStatisticId] = [Core].[Statistic].[StatisticId]"
+                sql = "SELECT [Core].[Statistic].StatisticId AS [ID], [Core].[Statistic].Title AS [Title], [Core].[Statistic].Description AS [Description], [Core].[Statistic].Version AS [Version], [Core].[Statistic].StatisticType AS [Type], [Core].[Statistic].Query AS [Query], [Core].[Statistic].DrillDownStatisticId, S1.Title AS [Drill Down], [Core].[Statistic].ExpiresAfterNMinutes AS [Service Refresh (mins)], [Core].[Statistic].ConcurTimeStamp AS [Concur Time Stamp] FROM [Core].[Statistic]  LEFT OUTER JOIN Core.[Statistic] S1 ON S1.[StatisticId] = [Core].[Statistic].[DrillDownStatisticId]"
             Case Else
                 Throw New SystemException("filterArgs.OptionalStringArgument not supported.")
         End Select
@@ -1325,8 +1325,7 @@ Partial Public Class Statistic
 
         'Go through blacklist to check for banned words
         For Each item In blackList
-            If queryString.Contains(" " & item) OrElse queryString.Contains(vbCrLf & item) OrElse
-               queryString.StartsWith(item) Then
+            If Regex.IsMatch(queryString, "(^|[\s()\]])" & Regex.Escape(item)) Then
                 errMsg = errMsg & "Invalid Operation Found: Query may only contain SELECT statement." & vbCrLf
                 Exit For
             End If

@@ -20,8 +20,8 @@ Partial Public Class TextToken
         Dim PropertyName As String = m.Name
         Dim PropertyFieldName As String
         Select Case PropertyName
-            Case "ID"
-                ' The Id property is named "ID" in this lookup and maps to the primary key column.
+            Case "Id", "ID"
+                ' The Id property maps to the primary key column.
                 PropertyFieldName = PRIMARY_KEY_FIELDNAME
             Case DISPLAY_FIELDNAME
                 PropertyFieldName = DISPLAY_FIELDNAME
@@ -469,6 +469,11 @@ Partial Public Class TextToken
                 If bObj.OpenRecord(TokId).Result <> IMethodResult.MethodResultStatus.Successful Then
                     bObj.AddNew()
                 End If
+                bObj.TextTokenName = dr("Name").ToString
+                bObj.ReplacementValue = dr("Replacement Value").ToString
+                bObj.IsProtected = Not IsDBNull(dr("Is Protected")) AndAlso CBool(dr("Is Protected"))
+                bObj.Comments = dr("Comments").ToString
+                If Not IsDBNull(dr("Deleted Date")) Then bObj.DeletedDate = dr("Deleted Date")
                 Dim result As IMethodResult = bObj.SaveRecord(broadCastEvents)
                 ' A failed row does not stop the loop. Every row is tried, and all error messages
                 ' are joined into errMsg.
@@ -549,19 +554,20 @@ Partial Public Class TextToken
         ' No DeletedDate condition is added, so soft-deleted tokens are returned unless the filter
         ' excludes them. The public overload passes an empty filter and returns every row.
         Dim strSQL As String = $"SELECT * FROM {TABLE_NAME}{strWhere}"
-        Dim dbCommand As DbCommand = FilterArgsToDbCommand(SysArgs, strSQL, filterArgs)
-        Try
-            Using dr As DbDataReader = Data.ExecuteReader(SysArgs, mDbTransaction, dbCommand)
-                Do While dr.Read()
-                    aTextToken = New TextToken(SysArgs, mDbTransaction)
-                    aTextToken.OpenRecordByDataReaderRow(dr)
-                    TextTokens.Add(aTextToken)
-                Loop
-            End Using
-            Return TextTokens
-        Catch ex As Exception
-            Throw ex
-        End Try
+        Using dbCommand As DbCommand = FilterArgsToDbCommand(SysArgs, strSQL, filterArgs)
+            Try
+                Using dr As DbDataReader = Data.ExecuteReader(SysArgs, mDbTransaction, dbCommand)
+                    Do While dr.Read()
+                        aTextToken = New TextToken(SysArgs, mDbTransaction)
+                        aTextToken.OpenRecordByDataReaderRow(dr)
+                        TextTokens.Add(aTextToken)
+                    Loop
+                End Using
+                Return TextTokens
+            Catch ex As Exception
+                Throw ex
+            End Try
+        End Using
     End Function
 
 #End Region

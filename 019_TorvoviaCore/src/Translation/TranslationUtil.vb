@@ -534,11 +534,12 @@ Namespace Translation
             _DebugCacheAllTranslatedWords = False
         End Sub
         ''' <summary>
-        ''' Each call adds another handler and starts a fresh set. StopDebugCacheAllTranslatedWords
-        ''' removes one handler only.
+        ''' Each call starts a fresh set. The handler is attached once, so one call to
+        ''' StopDebugCacheAllTranslatedWords detaches it.
         ''' </summary>
         Public Shared Sub DebugCacheAllTranslatedWords(sysArgs As ISystemArguments)
             DebugEnglishWordsCache = New HashSet(Of String)
+            RemoveHandler sysArgs.CoreApp.Translator.TextTranslationRequested, AddressOf Debug_Translator_TextTranslationRequested
             AddHandler sysArgs.CoreApp.Translator.TextTranslationRequested, AddressOf Debug_Translator_TextTranslationRequested
             _DebugCacheAllTranslatedWords = True
         End Sub

@@ -46,7 +46,7 @@ Public NotInheritable Class Util
 
 		Using ms As New MemoryStream()
 			img.Save(ms, format)
-			ret = ms.GetBuffer
+			ret = ms.ToArray
 			ms.Close()
 		End Using
 
@@ -61,7 +61,9 @@ Public NotInheritable Class Util
 		Dim newImage As Image
 		Using ms As New IO.MemoryStream(Convert.FromBase64String(base64String))
 			ms.Seek(0, SeekOrigin.Begin)
-			newImage = Image.FromStream(ms)
+			Using img As Image = Image.FromStream(ms)
+				newImage = New Bitmap(img)
+			End Using
 			ms.Close()
 		End Using
 		Return newImage
@@ -85,7 +87,7 @@ Public NotInheritable Class Util
 				c = Asc(Mid(value, pos, 1))
 				Select Case c
 					Case 48 To 57 '0-9 numbers
-						sbNumeric.Append(c)
+						sbNumeric.Append(Chr(c))
 						bNumeric = True
 					Case Else
 						If bNumeric = True And bDecimalSeperatorInserted = False Then
@@ -98,7 +100,7 @@ Public NotInheritable Class Util
 		Else
 			For pos As Integer = 1 To Len(value)
 				c = Asc(Mid(value, pos, 1))
-				sbNumeric.Append(c)
+				sbNumeric.Append(Chr(c))
 			Next
 		End If
 
@@ -140,11 +142,14 @@ Public NotInheritable Class Util
 #End Region
 
 	Public Shared Sub CopyWriteablePropertyValues(srcInstance As Object, destInstance As Object)
-		Dim dpiDest() As Reflection.PropertyInfo = srcInstance.GetType().GetProperties(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)
+		Dim dpiDest() As Reflection.PropertyInfo = destInstance.GetType().GetProperties(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)
 		Dim dpiSrc() As Reflection.PropertyInfo = srcInstance.GetType().GetProperties(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)
 		For Each dpi As Reflection.PropertyInfo In dpiDest
 			If dpi.CanWrite And dpi.CanRead Then
 				Dim pi As Reflection.PropertyInfo = Array.Find(dpiSrc, Function(dpi_ As Reflection.PropertyInfo) String.Compare(dpi_.Name, dpi.Name, True) = 0)
+				If pi Is Nothing Then
+					Continue For
+				End If
 				Dim value As Object
 
 				Select Case dpi.PropertyType.FullName
@@ -152,11 +157,11 @@ Public NotInheritable Class Util
 					' do not copy ArrayLists as they are Object List not Key/Value lists
 
 					Case "System.Byte[]"
-						value = dpi.GetValue(srcInstance, Nothing)
-						pi.SetValue(destInstance, value, Nothing)
+						value = pi.GetValue(srcInstance, Nothing)
+						dpi.SetValue(destInstance, value, Nothing)
 					Case Else
 						Try
-							pi.SetValue(destInstance, dpi.GetValue(srcInstance, Nothing), Nothing)
+							dpi.SetValue(destInstance, pi.GetValue(srcInstance, Nothing), Nothing)
 						Catch ex As Exception
 							Throw ex
 						End Try
@@ -411,14 +416,15 @@ Public NotInheritable Class Util
 			Return ""
 		End If
 		Dim sb As New StringBuilder
-		Dim iLimit As Integer = values.Length - 1
+		Dim bFirst As Boolean = True
 		For Each value As String In values
-			If Len(value) <= 0 Then
+			If excludeBlanks AndAlso Len(value) <= 0 Then
 				Continue For
 			End If
-			If sb.Length > 0 Then
+			If Not bFirst Then
 				sb.Append(seperator)
 			End If
+			bFirst = False
 			sb.Append(value)
 		Next
 		Return sb.ToString
@@ -475,7 +481,7 @@ Public NotInheritable Class Util
 
 		dt = New DataTable()
 		Dim dcKey As New DataColumn(KeyField, GetType(Integer))
-		dt.Columns.Add(KeyField)
+		dt.Columns.Add(dcKey)
 
 		Dim dcValue As New DataColumn(ValueField, GetType(String))
 		dt.Columns.Add(ValueField)
@@ -529,6 +535,9 @@ Public NotInheritable Class Util
 		End If
 		If dt Is Nothing Then
 			Throw New ArgumentNullException("dt")
+		End If
+		If lstObjects.Count = 0 Then
+			Return
 		End If
 
 		Dim dpi() As Reflection.PropertyInfo = lstObjects(0).GetType().GetProperties(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance)
@@ -608,6 +617,9 @@ Public NotInheritable Class Util
 	''' </summary>
 	Public Shared Function DataTableFromXmlString(ByVal xmlString As String) As DataTable
 		Dim dt As New DataTable
+		If String.IsNullOrEmpty(xmlString) Then
+			Return dt
+		End If
 		Using ms As Stream = StringToStream(xmlString)
 			ms.Position = 0
 			dt.ReadXml(ms)
@@ -972,7 +984,7 @@ Public NotInheritable Class Util
 						bLastUpperCase = True
 					End If
 				Case 48 To 57    ' 0-9 numeric
-					If bLastUpperCase Or bLastNumeric Then
+					If bLastNumeric Then
 						' If prevous character was numeric then append this character
 						result &= [char]
 					Else
@@ -984,7 +996,7 @@ Public NotInheritable Class Util
 					bLastUpperCase = False
 					If bLastNumeric Then
 						bLastNumeric = False
-						result &= " " & [char]
+						result &= If(Char.IsLetter([char], 0), " ", "") & [char]
 					Else
 						result &= [char]
 					End If

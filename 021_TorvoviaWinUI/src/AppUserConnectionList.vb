@@ -132,6 +132,7 @@ Public Class AppUserConnectionList
             rtn = AppUserConnectionListControl1.AskToSaveChanges(Me.Text)
             If rtn = MsgBoxResult.Cancel Then
                 e.Cancel = True
+                Exit Sub
             End If
 
             'STOP THE AUTO REFRESH TIMER

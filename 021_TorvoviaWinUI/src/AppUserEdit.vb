@@ -75,9 +75,9 @@ Public Class AppUserEdit
             mKeyValue = CInt(value)
             If blnIdChanged Then
                 RaiseEvent IdChanged(value)
-                ' ***** rebind any data source bound grids
-                AppUserToAppUserGroupCheckedListControlLoad()
             End If
+            ' ***** rebind any data source bound grids
+            AppUserToAppUserGroupCheckedListControlLoad()
         Catch ex As Exception
             mSysArgs.ShowErr(Me.Name & "." & System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
         End Try
@@ -439,6 +439,7 @@ Public Class AppUserEdit
         Me.DefaultValues = defaultValues
         If Not OpenRecord(id) Then
             Me.Close()
+            AppUserEdit_FormClosed(Me, New FormClosedEventArgs(CloseReason.None))
             Me.Dispose()
         Else
             BaseTabsRefresh()
@@ -573,7 +574,10 @@ Public Class AppUserEdit
                         End If
                     End With
                     Dim errMsg As String = String.Empty
-                    If Not AppUserToAppUserGroupCheckedListSave(errMsg) Then Exit Function
+                    If Not AppUserToAppUserGroupCheckedListSave(errMsg) Then
+                        MessageBoxShow(errMsg, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        Exit Function
+                    End If
                 End If
                 ' ***** Reset dirty flag
                 DirtyReset()
@@ -632,7 +636,7 @@ Public Class AppUserEdit
         AddDataBoundCountrol(CmbAppUserTypeId, "AppUserTypeId")
         AddDataBoundCountrol(ChkIsProtected, "IsProtected")
         AddDataBoundCountrol(TxtEmailAddress, "EmailAddress")
-        AddDataBoundCountrol(ChkIsLDAPUser, "UseEnterKeyAsTab")
+        AddDataBoundCountrol(ChkIsLDAPUser, "IsLdapUser")
         AddDataBoundCountrol(ChkAllowStatisticsAccess, "AllowStatisticsAccess")
         AddDataBoundCountrol(ChkActivated, "Activated")
         AddDataBoundCountrol(ChkSupervisor, "Supervisor")
@@ -923,6 +927,7 @@ Public Class AppUserEdit
                 .ParentId = CInt(Id)
                 If .SaveData(errMsg) = False Then
                     objObjectEvents.CacheDrop()
+                    Return False
                 Else
                     objObjectEvents.CacheObjectTypeCommit()
                 End If
@@ -1040,6 +1045,7 @@ Public Class AppUserEdit
             AllowStatisticsAccess = .AllowStatisticsAccess
             UserActivated = .Activated
             Supervisor = .Supervisor
+            BtnUnlockUser.Enabled = True
             ' Unlocking is offered only to admin users, on a stored record that is locked.
             BtnUnlockUser.Visible = mSysArgs.IsAdminUser AndAlso
                 Not IsNew() AndAlso

@@ -193,8 +193,8 @@ Partial Class AppUserGroupList
         Me.Text = "App User Group List"
         Me.Controls.SetChildIndex(Me.PnlBottom, 0)
         Me.Controls.SetChildIndex(Me.AppUserGroupListControl1, 0)
-        Me.Controls.SetChildIndex(Me.XtraTabControlMain, 0)
         Me.Controls.SetChildIndex(Me.SplitterControl1, 0)
+        Me.Controls.SetChildIndex(Me.XtraTabControlMain, 0)
         CType(Me.PnlBottom, System.ComponentModel.ISupportInitialize).EndInit()
         Me.PnlBottom.ResumeLayout(False)
         Me.PnlOkCancel.ResumeLayout(False)

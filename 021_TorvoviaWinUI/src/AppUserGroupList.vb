@@ -95,6 +95,7 @@ Public Class AppUserGroupList
             result = AppUserGroupListControl1.AskToSaveChanges(Text)
             If result = MsgBoxResult.Cancel Then
                 e.Cancel = True
+                Return
             End If
             AppUserGroupListControl1.Close()
             AppUserGroupToObjectSecurityGroupListControl1.Close()

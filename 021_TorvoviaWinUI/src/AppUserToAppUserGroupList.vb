@@ -6,6 +6,7 @@ Imports Torvovia.Interfaces
 Public Class AppUserToAppUserGroupList
     Inherits BaseForms.BaseListForm
     Private mSelectMessageID As Long
+    Private mOkClicked As Boolean
 
     Public Sub New(ByVal sysArgs As ISystemArguments)
 
@@ -61,13 +62,10 @@ Public Class AppUserToAppUserGroupList
 #End Region
 
     Private Sub AppUserToAppUserGroupList_OkClicked() Handles MyBase.OkClicked
-        If Me.mSelectMessageID <> 0 Then
-            mSysArgs.ObjectEvents.SendMessage(mSelectMessageID, Me.AppUserToAppUserGroupListControl1.SelectedKeyValue)
-            ' Cleared before closing, so if the save prompt cancels the close, a second OK does
-            ' not send the selection again.
-            mSelectMessageID = 0
-        End If
+        ' The selection is sent from FormClosing, only once the save prompt lets the window close.
+        mOkClicked = True
         Me.Close()
+        mOkClicked = False
     End Sub
 
     Private Sub AppUserToAppUserGroupList_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
@@ -80,6 +78,10 @@ Public Class AppUserToAppUserGroupList
         Catch ex As Exception
             mSysArgs.ShowErr(Me, ex)
         End Try
+        If Not e.Cancel AndAlso mOkClicked AndAlso Me.mSelectMessageID <> 0 Then
+            mSysArgs.ObjectEvents.SendMessage(mSelectMessageID, Me.AppUserToAppUserGroupListControl1.SelectedKeyValue)
+            mSelectMessageID = 0
+        End If
     End Sub
 
     Private Sub AppUserToAppUserGroupList_CancelClicked() Handles MyBase.CancelClicked

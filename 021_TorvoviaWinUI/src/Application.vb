@@ -77,6 +77,7 @@ Public NotInheritable Class Application
                 If .NewDatabaseIsRequired Then
                     If startUpArgs Is Nothing Then
                         MessageBoxHelper.MessageBoxShowErr("Sorry, can not create a new database, startUpArgs is required and was not supplied.", "Connect - Create new database failed.")
+                        Return False
                     Else
                         ' NewCatalogName and ConnectionStringWithoutCatalog are written back
                         ' to startUpArgs so the caller can create the database afterwards.

@@ -397,7 +397,9 @@ Partial Public Class BaseDapperListControl
             With gvList.Appearance.Row
                 ' This keeps the row font's family, size and existing style and adds Italic. For
                 ' example, Bold becomes Bold Or Italic.
+                Dim oldFont As Font = _IsDeletedFont
                 _IsDeletedFont = New Font(.Font, .Font.Style Or FontStyle.Italic)
+                If oldFont IsNot Nothing Then oldFont.Dispose()
             End With
         End If
 

@@ -55,8 +55,8 @@ Public Class BaseFormManager
   ''' Get the value of a setting
   ''' </summary>
   Public Function GetValue(branchName As String, keyName As String, defaultValue As String) As String Implements IRadBaseFormManager.GetValue
-    ' With no user an empty string is returned, not defaultValue, and SetValue saves nothing.
-    If _appUserId = 0 Then Return ""
+    ' With no user defaultValue is returned, and SetValue saves nothing.
+    If _appUserId = 0 Then Return defaultValue
     Dim value As String
 
     value = AppUser.UserRegistry.GetValue(_appUserId, branchName, keyName, defaultValue)

@@ -237,15 +237,14 @@ Public Class BaseDapperEditForm
    End Sub
 
    ''' <summary>
-   ''' Recurses only into ContainerControl children; editors inside other containers keep their
-   ''' setting.
+   ''' Recurses into every control that has children, so editors inside any container are set.
    ''' </summary>
    Private Sub SetAllControlsToReadOnly(ctrlCollection As Control.ControlCollection)
       For Each ctrl As Control In ctrlCollection
          If TypeOf ctrl Is BaseEdit Then
             DirectCast(ctrl, BaseEdit).Properties.ReadOnly = True
-         ElseIf TypeOf ctrl Is ContainerControl Then
-            SetAllControlsToReadOnly(DirectCast(ctrl, ContainerControl).Controls)
+         ElseIf ctrl.HasChildren Then
+            SetAllControlsToReadOnly(ctrl.Controls)
          End If
       Next ctrl
    End Sub
@@ -481,12 +480,14 @@ Public Class BaseDapperEditForm
    Private Sub BaseEditForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
       With e
          ' Modifiers must equal Alt alone, so Ctrl+Alt+N and similar combinations do not match.
-         If .KeyCode = Keys.N AndAlso .Modifiers = Keys.Alt Then
+         If .KeyCode = Keys.N AndAlso .Modifiers = Keys.Alt AndAlso Not _readOnly Then
             .Handled = True
             Dim bCancel As Boolean
             RaiseEvent AddButtonClicked(bCancel)
          ElseIf .KeyCode = Keys.S AndAlso .Modifiers = Keys.Alt Then
             .Handled = True
+            If _readOnly Then Exit Sub
+            If CoreRegistry.AppReg.EnforceSecurityOnSavingEditForms AndAlso Not mSysArgs.IsAdminUser AndAlso Not (btnSave.Visible AndAlso btnSave.Enabled) Then Exit Sub
             ' mSavingRecord is True only while the SaveButtonClicked handlers run, the same as for
             ' the Save button.
             mSavingRecord = True

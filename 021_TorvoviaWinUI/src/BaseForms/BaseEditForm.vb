@@ -252,7 +252,7 @@ Public Class BaseEditForm
     End Property
 
     ''' <summary>
-    ''' Recurses only into ContainerControl instances. BaseEdit editors become read-only and all
+    ''' Recurses into every control that has child controls. BaseEdit editors become read-only and all
     ''' other controls are left unchanged.
     ''' </summary>
     Private Sub SetAllControlsToReadOnly(ByVal ctrlCollection As Control.ControlCollection)
@@ -261,7 +261,7 @@ Public Class BaseEditForm
         For Each ctrl In ctrlCollection
             If TypeOf ctrl Is BaseEdit Then
                 CType(ctrl, BaseEdit).Properties.ReadOnly = True
-            ElseIf TypeOf ctrl Is ContainerControl Then
+            ElseIf ctrl.HasChildren Then
                 SetAllControlsToReadOnly(ctrl.Controls)
             End If
         Next
@@ -565,9 +565,12 @@ Public Class BaseEditForm
             Return mSourceGridView
         End Get
         Set(ByVal value As DevExpress.XtraGrid.Views.Grid.GridView)
+            If mSourceGridView IsNot Nothing Then
+                RemoveHandler mSourceGridView.FocusedRowChanged, AddressOf SourceGridView_FocusedRowChanged
+            End If
             mSourceGridView = value
-            ' A Nothing value throws here. Each assignment attaches another FocusedRowChanged
-            ' handler, while FormClosed detaches only one, from the current grid.
+            ' A Nothing value throws here. Each assignment detaches the handler from the previous
+            ' grid before attaching it to the new one.
             ControlNavigator1.NavigatableControl = value.GridControl
             AddHandler mSourceGridView.FocusedRowChanged, AddressOf SourceGridView_FocusedRowChanged
 
@@ -597,7 +600,7 @@ Public Class BaseEditForm
         id = Me.Id
         ' Column 0 of the source grid is taken as the record id. When the current Id equals 0,
         ' moving rows does not open another record.
-        If val IsNot Nothing AndAlso Not id.Equals(0) Then
+        If val IsNot Nothing AndAlso id IsNot Nothing AndAlso Not id.Equals(0) Then
             If val.Equals(id) Then
                 ' same id as current record
             Else
@@ -650,7 +653,7 @@ Public Class BaseEditForm
         End If
 
         With mSourceGridView
-            ControlNavigator1.Text = String.Format("Record {0} of {1}", .FocusedRowHandle, .RowCount)
+            ControlNavigator1.Text = String.Format("Record {0} of {1}", .FocusedRowHandle + 1, .RowCount)
         End With
 
     End Sub

@@ -249,6 +249,10 @@ Public Class BaseForm
                             ' only the first close in those states writes a value.
                             If mNormalFormProperties Is Nothing Then Exit Sub
                             SettingsCompile(objFormProperties)
+                            objFormProperties.Width = Me.RestoreBounds.Width
+                            objFormProperties.Height = Me.RestoreBounds.Height
+                            objFormProperties.X = Me.RestoreBounds.X
+                            objFormProperties.Y = Me.RestoreBounds.Y
                             objFormProperties.WindowStateValue = FormWindowState.Maximized
                         Case FormWindowState.Minimized
                             If mNormalFormProperties Is Nothing Then Exit Sub
@@ -319,10 +323,10 @@ Public Class BaseForm
                 mSysArgs.ObjectEvents.ObjectChanged("ShowEnquiry", 0, Nothing)
             End If
         ElseIf e.KeyCode = Keys.F AndAlso e.Modifiers = Keys.Control Then
-            Dim frmFind As New BaseFindForm(mSysArgs)
-            ' A new find form is built on every Ctrl+F, but it is shown only while
+            ' A new find form is built and shown only while
             ' BaseFindForm.Open is false.
             If Not BaseFindForm.Open Then
+                Dim frmFind As New BaseFindForm(mSysArgs)
                 frmFind.Show()
             End If
         ElseIf e.KeyCode = Keys.F1 Then
@@ -642,7 +646,7 @@ Public Class BaseForm
     ''' Bounds as they were at Load, before saved settings. Target of Ctrl+F9 and of the off-screen
     ''' fallback.
     ''' </summary>
-    Private mOriginalFormProperties As New FormProperties
+    Private mOriginalFormProperties As FormProperties
     Private Sub OriginalSettingsRestore()
         If mOriginalFormProperties IsNot Nothing Then
 

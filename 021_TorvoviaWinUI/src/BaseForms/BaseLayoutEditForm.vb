@@ -255,14 +255,14 @@ Public Partial Class BaseLayoutEditForm : Inherits BaseForm
   End Property
 
   ''' <summary>
-  ''' Descends only into ContainerControl children such as user controls. Editors inside panels or
-  ''' tab controls that are not ContainerControls are not visited.
+  ''' Descends into every child control that has children of its own, such as user controls,
+  ''' panels and tab pages.
   ''' </summary>
   Private Sub SetAllControlsToReadOnly(ctrlCollection As Control.ControlCollection)
     For Each ctrl As Control In ctrlCollection
       If TypeOf ctrl Is BaseEdit Then
         DirectCast(ctrl, BaseEdit).Properties.ReadOnly = True
-      ElseIf TypeOf (ctrl) Is ContainerControl Then
+      ElseIf ctrl.HasChildren Then
         SetAllControlsToReadOnly(ctrl.Controls)
       End If
     Next
@@ -513,9 +513,9 @@ Public Partial Class BaseLayoutEditForm : Inherits BaseForm
     If e.KeyCode = Keys.N AndAlso e.Modifiers = Keys.Alt Then
       'Add Keyboard shortcut
       e.Handled = True
-      ' The keyboard shortcuts raise the events even when read-only mode has hidden the buttons.
+      ' The add shortcut raises its event even when read-only mode has hidden the button.
       RaiseEvent AddButtonClicked(Cancel)
-    ElseIf e.KeyCode = Keys.S AndAlso e.Modifiers = Keys.Alt Then
+    ElseIf e.KeyCode = Keys.S AndAlso e.Modifiers = Keys.Alt AndAlso Not _readOnly Then
       'Save Keyboard shortcut
       e.Handled = True
       mSavingRecord = True

@@ -69,6 +69,7 @@ Partial Class BaseListControl
                 Me.barButtonItemReactivateDeleted.Visibility = BarItemVisibility.Never
                 Me.barCheckItemHideDeleted.Visibility = BarItemVisibility.Never
             End If
+            Me.GridRowStyleVariablesInit()
         End Set
     End Property
 
@@ -123,7 +124,9 @@ Partial Class BaseListControl
             With Me.gvList.Appearance.Row
                 ' A new font is built from the row appearance font with Italic added to its
                 ' existing style. For example, Bold becomes Bold Italic.
+                Dim oldFont As Font = Me._IsDeletedFont
                 Me._IsDeletedFont = New Font(.Font, .Font.Style Or FontStyle.Italic)
+                If oldFont IsNot Nothing Then oldFont.Dispose()
             End With
         End If
     End Sub

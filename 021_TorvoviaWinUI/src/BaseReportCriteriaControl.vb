@@ -153,8 +153,8 @@ Partial Public Class BaseReportCriteriaControl
     Public Overridable Function SaveCriteria(criteria As IReportCriteriaControl, name As String, description As String) As IMethodResult
         Dim objResult As IMethodResult = Nothing
         If criteria.IsLoadedFromCriteria = False Then
-            LoadedReportCriteria = New Core.ReportCriteriaControlFilterArgument(mSysArgs)
-            LoadedReportCriteria.AddNew()
+            criteria.LoadedReportCriteria = New Core.ReportCriteriaControlFilterArgument(mSysArgs)
+            criteria.LoadedReportCriteria.AddNew()
         End If
         Try
             With criteria.LoadedReportCriteria
@@ -252,7 +252,7 @@ Partial Public Class BaseReportCriteriaControl
         If (_RenreLorSchedule IsNot Nothing) And (_CurrentScheduleProcess IsNot Nothing) Then
             _RenreLorSchedule.ScheduleFactory.AddLogItem(_CurrentScheduleProcess, Message & vbNewLine & ex.ToString, Constants.ScheduleLogImportanceIndex.Exception)
         Else
-            mSysArgs.ShowErr(sender, ex)
+            mSysArgs.ShowErr(sender, Message, ex)
         End If
     End Sub
     Private _RenreLorSchedule As IRenreLorSchedule

@@ -388,9 +388,9 @@ Partial Public Class BaseReportCriteriaControlUsingComponent
             End If
 
         Catch ex As Exception
-            ' When criteria is this control, clearing LoadedReportCriteria means a later
-            ' SaveCriteria adds a new record. It will not update the set that failed to load.
-            LoadedReportCriteria = Nothing
+            ' Clearing the criteria's LoadedReportCriteria means a later SaveCriteria adds a new
+            ' record. It will not update the set that failed to load.
+            criteria.LoadedReportCriteria = Nothing
             Return New MethodResult("Error Loading Saved Criteria into Report Args: " & ex.Message, ex)
         End Try
 
@@ -472,8 +472,8 @@ Partial Public Class BaseReportCriteriaControlUsingComponent
 
         ' Setup New Report Criteria Control Record if this is not an update of an existing one
         If criteria.IsLoadedFromCriteria = False Then
-            Me.LoadedReportCriteria = New ReportCriteriaControlFilterArgument(mSysArgs)
-            LoadedReportCriteria.AddNew()
+            criteria.LoadedReportCriteria = New ReportCriteriaControlFilterArgument(mSysArgs)
+            criteria.LoadedReportCriteria.AddNew()
         End If
 
         ' SAVE CRITERIA

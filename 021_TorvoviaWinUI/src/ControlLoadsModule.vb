@@ -45,10 +45,12 @@ Public Class ControlLoadsModule
     ' loop.
     Data.AddItemToDataTable(dtLDAPGroups, addItem)
 
-    ' Rows(0) must already exist here, so this relies on AddItemToDataTable having added the extra
-    ' row. On a table that is still empty at this point the indexer throws. The assignment gives
-    ' that row an empty-string Id, whatever Id the helper wrote into it.
-    dtLDAPGroups.Rows(0).Item(0) = String.Empty
+    ' Rows(0) exists here only when AddItemToDataTable added the extra row, so the assignment runs
+    ' only then. The assignment gives that row an empty-string Id, whatever Id the helper wrote
+    ' into it.
+    If dtLDAPGroups.Rows.Count > 0 Then
+      dtLDAPGroups.Rows(0).Item(0) = String.Empty
+    End If
 
     ' DirectCast throws InvalidCastException if ApplicationRegistry is not a Core.AppRegistry.
     ' When LDAP authentication is off, no directory call is made and the lookup holds only the

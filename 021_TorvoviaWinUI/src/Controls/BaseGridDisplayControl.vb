@@ -94,23 +94,24 @@ Namespace Controls
             ' Any failure while building or printing the document is shown in a dialog and is not
             ' passed on to the caller.
             Try
-                Dim printableComponentLink1 As PrintableComponentLink = New PrintableComponentLink(New PrintingSystem())
-                printableComponentLink1.Component = CType(gridToPrint, IBasePrintable)
-                printableComponentLink1.CreateDocument()
+                Using ps As PrintingSystem = New PrintingSystem(), printableComponentLink1 As PrintableComponentLink = New PrintableComponentLink(ps)
+                    printableComponentLink1.Component = CType(gridToPrint, IBasePrintable)
 
-                printableComponentLink1.PrintingSystem.PageSettings.Landscape = True
-                ' A4 is the default. Letter is used only when the registry default is Letter, and
-                ' every other paper kind falls back to A4.
-                printableComponentLink1.PaperKind = System.Drawing.Printing.PaperKind.A4
-                ' Needs SysArgs to read the application registry.
-                If CoreRegistry.AppReg(mSysArgs).DefaultPaperKind = System.Drawing.Printing.PaperKind.Letter Then printableComponentLink1.PaperKind = System.Drawing.Printing.PaperKind.Letter
+                    printableComponentLink1.Landscape = True
+                    ' A4 is the default. Letter is used only when the registry default is Letter,
+                    ' and every other paper kind falls back to A4.
+                    printableComponentLink1.PaperKind = System.Drawing.Printing.PaperKind.A4
+                    ' Needs SysArgs to read the application registry.
+                    If CoreRegistry.AppReg(mSysArgs).DefaultPaperKind = System.Drawing.Printing.PaperKind.Letter Then printableComponentLink1.PaperKind = System.Drawing.Printing.PaperKind.Letter
+                    printableComponentLink1.CreateDocument()
 
-                ' When not previewing, the print dialog opens so the user picks the printer.
-                If showPreview Then
-                    printableComponentLink1.ShowPreviewDialog()
-                Else
-                    printableComponentLink1.PrintDlg()
-                End If
+                    ' When not previewing, the print dialog opens so the user picks the printer.
+                    If showPreview Then
+                        printableComponentLink1.ShowPreviewDialog()
+                    Else
+                        printableComponentLink1.PrintDlg()
+                    End If
+                End Using
             Catch ex As Exception
                 ErrorHandlerForm.ShowErrorDialog("Error Printing Chart", ex.Message)
             End Try

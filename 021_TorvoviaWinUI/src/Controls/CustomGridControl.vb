@@ -26,7 +26,7 @@ Public Class CustomGridControl
   ''' Both declarations are used only by Thread_Start during an export.
   ''' </summary>
   Private Declare Function EmptyWorkingSet Lib "psapi.dll" (ByVal hProcess As IntPtr) As Long
-  Private Declare Function SetProcessWorkingSetSize Lib "kernel32.dll" (ByVal process As IntPtr, ByVal minimumWorkingSetSize As Integer, ByVal maximumWorkingSetSize As Integer) As Integer
+  Private Declare Function SetProcessWorkingSetSize Lib "kernel32.dll" (ByVal process As IntPtr, ByVal minimumWorkingSetSize As IntPtr, ByVal maximumWorkingSetSize As IntPtr) As Integer
 
   Public Event CustomizableObjectSelected(ByVal sender As Object, ByVal columnOrGridView As Object) Implements IDisplayGrid.CustomizableObjectSelected
   ''' <summary>
@@ -376,7 +376,7 @@ Public Class CustomGridControl
       GridView.OptionsView.ShowAutoFilterRow = value
       ' Setting Checked raises BciShowAutoFilterRow_CheckedChanged, which also raises
       ' ShowAutoFilterRowCheckedChanged.
-      BciShowAutoFilterRow.Checked = value
+      If BciShowAutoFilterRow IsNot Nothing Then BciShowAutoFilterRow.Checked = value
     End Set
   End Property
 
@@ -648,9 +648,10 @@ Public Class CustomGridControl
 
   Public Property ShowMultiSelectMenuItem As Boolean
     Get
-      Return BciMultiSelect.Visibility = BarItemVisibility.Always
+      Return BciMultiSelect IsNot Nothing AndAlso BciMultiSelect.Visibility = BarItemVisibility.Always
     End Get
     Set(value As Boolean)
+      If BciMultiSelect Is Nothing Then Exit Property
       If value Then
         BciMultiSelect.Visibility = BarItemVisibility.Always
       Else
@@ -822,6 +823,7 @@ Public Class CustomGridControl
         TryCast(enumer, IDisposable).Dispose()
       End If
     End Try
+    ColumnFormatMenuItems.Clear()
   End Sub
 
   Private Sub AddColumnFormatMenu(miSub As DevExpress.Utils.Menu.DXSubMenuItem, tag As GridFormatHelper.GridFormatFieldTag)
@@ -865,8 +867,8 @@ Public Class CustomGridControl
 
       Try
         th.IsBackground = True
-        th.Start()
         ExportStart = True
+        th.Start()
 
         If New Torvovia.Core.AppRegistry(Me.SysArgs).UseExporterFactoryMethod Then 'DevExpress changed behaviour when upgrading from 18.1 to 21.x
           'Use ExporterFactory to identify the exporter to be used. ExporterFactory
@@ -913,9 +915,9 @@ Public Class CustomGridControl
       GC.Collect()
       GC.WaitForPendingFinalizers()
       GC.RemoveMemoryPressure(GC.GetTotalMemory(True))
-      EmptyWorkingSet(Process.GetCurrentProcess().Handle)
       If Environment.OSVersion.Platform = PlatformID.Win32NT Then
-        SetProcessWorkingSetSize(Process.GetCurrentProcess().Handle, -1, -1)
+        EmptyWorkingSet(Process.GetCurrentProcess().Handle)
+        SetProcessWorkingSetSize(Process.GetCurrentProcess().Handle, New IntPtr(-1), New IntPtr(-1))
       End If
       Thread.Sleep(1000)
     End While

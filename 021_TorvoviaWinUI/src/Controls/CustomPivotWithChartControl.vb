@@ -247,10 +247,6 @@ Partial Public Class CustomPivotWithChartControl
         Me.biPivotGridOptions.MergeOrder = 5
         Me.biPivotGridOptions.Glyph = My.Resources.properties_16x16
 
-        Me.biTransposeChartValues = New DevExpress.XtraBars.BarCheckItem(barManager, False)
-        Me.biTransposeChartValues.Caption = "Auto Transpose Chart Values"
-        Me.biPivotGridOptions.AddItem(Me.biTransposeChartValues)
-
         Me.biColumnsAsSeries = New DevExpress.XtraBars.BarCheckItem(barManager, True)
         Me.biColumnsAsSeries.Caption = "Generate Series from Columns"
         Me.biPivotGridOptions.AddItem(Me.biColumnsAsSeries)
@@ -456,8 +452,8 @@ Partial Public Class CustomPivotWithChartControl
         layoutOptions.ChartLayoutOptions = Me.mChartContainer.GetChartLayoutOptions
         layoutOptions.PivotGridShowFilterArea = Me.ShowFilterRowHeaders
         layoutOptions.DisplayModeIndex = Me.DisplayMode
-        ' This reads the menu check item, so SetupCustomMenuItems must already have run with a bar
-        ' manager. GetLayoutString also needs the chart container created in Init.
+        ' This reads the menu check item, or the grid's print option when there is no menu.
+        ' GetLayoutString also needs the chart container created in Init.
         layoutOptions.MergeRowFieldValues = Me.MergeRowFieldValues
 
         Return layoutOptions.GetSerializedString
@@ -1207,7 +1203,7 @@ Partial Public Class CustomPivotWithChartControl
                             .Tag = e.Field
                             .Caption = "ISO Week"
                             .BeginGroup = False
-                            .Checked = (e.Field.GroupInterval = PivotGroupInterval.DateWeekOfYear)
+                            .Checked = (e.Field.GroupInterval = PivotGroupInterval.Custom AndAlso e.Field.Tag IsNot Nothing AndAlso CInt(e.Field.Tag) = CustomGroupingIntervalEnum.IsoWeek)
                             ' Under a LinqServerModeSource the item is still created and wired,
                             ' but it is hidden.
                             If TypeOf Me.PivotGrid.DataSource Is DevExpress.Data.Linq.LinqServerModeSource Then
@@ -1282,6 +1278,7 @@ Partial Public Class CustomPivotWithChartControl
         Do While miIter.MoveNext
             RemoveHandler DirectCast(miIter.Current, DevExpress.Utils.Menu.DXMenuItem).Click, AddressOf menuFormatColumn_Clicked
         Loop
+        ColumnFormatMenuItems.Clear()
     End Sub
 
     Private Sub menuFormatColumn_Clicked(ByVal sender As Object, ByVal e As EventArgs)
@@ -1300,6 +1297,11 @@ Partial Public Class CustomPivotWithChartControl
             If mi.Tag Is Nothing Then Exit Sub
             Dim pgf As PivotGridField = TryCast(mi.Tag, PivotGridField)
             If pgf Is Nothing Then Exit Sub
+
+            If Not mi.Checked Then
+                pgf.GroupInterval = PivotGroupInterval.Default
+                Exit Sub
+            End If
 
             ' The Tag is set before the interval switches to Custom, so the CustomGroupInterval
             ' handler, which reads the Tag, finds IsoWeek when regrouping runs.
@@ -1542,9 +1544,14 @@ Partial Public Class CustomPivotWithChartControl
     <ComponentModel.DefaultValue(False)>
     Public Property MergeRowFieldValues As Boolean
         Get
+            If BciMergeRowFieldValues Is Nothing Then Return Me.PivotGrid.OptionsPrint.MergeRowFieldValues
             Return BciMergeRowFieldValues.Checked
         End Get
         Set(value As Boolean)
+            If BciMergeRowFieldValues Is Nothing Then
+                Me.PivotGrid.OptionsPrint.MergeRowFieldValues = value
+                Exit Property
+            End If
             BciMergeRowFieldValues.Checked = value
             MergeRowFieldValuesRefresh()
         End Set
@@ -1657,7 +1664,7 @@ Partial Public Class CustomPivotWithChartControl
             ' the integer 1235, which gives 4 digits, so the value is rounded to 6 decimals and
             ' shows as 1234.56789.
             Dim digits As Integer = System.Convert.ToInt64(num).ToString().Length
-            result = Decimal.Round(num, 10 - digits).ToString()
+            result = Decimal.Round(num, Math.Max(0, 10 - digits)).ToString()
         End If
         Return result
 

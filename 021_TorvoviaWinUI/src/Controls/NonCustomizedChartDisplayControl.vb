@@ -27,7 +27,18 @@ Namespace Controls
     Public Sub ClosingControl() Implements IDisplayChart.ClosingControl
         ' The hover handler uses ToolTipController1 without a null check, so call this only once
         ' hot tracking has ended.
-        Me.ToolTipController1 = Nothing
+        Me.ReleaseToolTipController()
+    End Sub
+
+    Private Sub ReleaseToolTipController()
+        If Me.ToolTipController1 IsNot Nothing Then
+            Me.ToolTipController1.Dispose()
+            Me.ToolTipController1 = Nothing
+        End If
+    End Sub
+
+    Private Sub NonCustomizedChartDisplayControl_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        Me.ReleaseToolTipController()
     End Sub
 
     Public Sub ExportToFile() Implements IDisplayChart.ExportToFile

@@ -276,7 +276,7 @@ Partial Class AppLog
         '
         'GroupFooter1
         '
-        Me.GroupFooter1.Controls.AddRange(New DevExpress.XtraReports.UI.XRControl() {Me.GroupFooter1FieldTable0, Me.GroupFooter1FieldTable1})
+        Me.GroupFooter1.Controls.AddRange(New DevExpress.XtraReports.UI.XRControl() {Me.GroupFooter1FieldTable0, Me.GroupFooter1FieldTable1, Me.GroupFooter1XrLine})
         Me.GroupFooter1.Height = 41
         Me.GroupFooter1.Level = 0
         Me.GroupFooter1.Name = "GroupFooter1"

@@ -196,6 +196,7 @@ Public Class DesktopCanvas
     Dim oStat As IDockingControlsInterface
     ' Only the first child of the panel's container is checked for a statistic control.
     ' StatisticChanged searches recursively instead.
+    If panel.ControlContainer.Controls.Count = 0 Then Exit Sub
     oStat = TryCast(panel.ControlContainer.Controls(0), IDockingControlsInterface)
     If oStat Is Nothing Then Exit Sub
 
@@ -433,6 +434,7 @@ Public Class DesktopCanvas
     If panel.Visibility = DockVisibility.Hidden Then Exit Sub
     Dim oResults As IMethodResult
     Dim oStat As IDockingControlsInterface
+    If panel.ControlContainer.Controls.Count = 0 Then Exit Sub
     oStat = TryCast(panel.ControlContainer.Controls(0), IDockingControlsInterface)
     If oStat Is Nothing Then Exit Sub
 
@@ -525,7 +527,6 @@ Public Class DesktopCanvas
 
     End With
 
-    frmList.OpenForm()
   End Sub
 
   Private Sub DockManager1_RegisterDockPanel(sender As Object, e As DockPanelEventArgs) Handles DockManager1.RegisterDockPanel
@@ -750,9 +751,10 @@ Public Class DesktopCanvas
       Next
       MessageBoxHelper.MessageBoxShowInfo("Import Successful", "")
 
-      objObjectEvents.CacheDrop()
     Catch ex As Exception
       mSysArgs.ShowErr(Me, ex)
+    Finally
+      objObjectEvents.CacheDrop()
     End Try
   End Sub
 

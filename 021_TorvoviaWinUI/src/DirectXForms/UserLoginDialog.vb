@@ -61,6 +61,7 @@ Public Class UserLoginDialog
         _app = MyApp
         _startUpArgs = startUpArgs
         mUserPreLoginSettings = If(startUpArgs.UserPreLoginSettings, New UserPreLoginSettings)
+        _storedTranslationId = mUserPreLoginSettings.UserTranslatoinId
         ShowTranslationSelectionOnLogOnForm = startUpArgs.ShowTranslationSelectionOnLogOnForm
         InitApplicationDefaultStyles()
         If ShowTranslationSelectionOnLogOnForm Then InitTranslationTypeSelect()
@@ -239,6 +240,8 @@ Public Class UserLoginDialog
     Public CancelClicked As Boolean
 
     Private _startUpArgs As StartUpArguments
+    Private _storedTranslationId As Integer
+    Private _translationPickedByUser As Boolean
     Private mSQLServerLogin As SQLServerLogin
     Private szMirrorConfigs As String
     Private _app As ISeltaRenApplication
@@ -366,7 +369,9 @@ Public Class UserLoginDialog
                         _app.AppUserId = _userId
                     End With
             End Select
-            If ShowTranslationSelectionOnLogOnForm AndAlso SelectedTranslationTypeId <> UserPreLoginSettings.UserTranslatoinId Then
+            ' The user's translation is written only when a language was picked in this dialog,
+            ' since the selection always starts at the default (0) and not at the stored id.
+            If ShowTranslationSelectionOnLogOnForm AndAlso _translationPickedByUser AndAlso SelectedTranslationTypeId <> _storedTranslationId Then
                 TranslationUtil.SetCurrentUserTranslation(_app.SysArgs, SelectedTranslationTypeId, True)
             End If
             Return True
@@ -394,10 +399,11 @@ Public Class UserLoginDialog
 
     Private Sub popupLanguage_ElementMouseClick(sender As Object, e As DxHtmlElementMouseEventArgs) Handles popupLanguage.ElementMouseClick
         Try
-            Dim res As String = New String(e.Element.ParentElement.Id.Except("mi").ToArray())
+            Dim res As String = e.Element.ParentElement.Id.Replace("mi", "")
             If res.Length > 0 Then
                 Dim translationTypeId As Integer = CInt(res)
                 SelectedTranslationTypeId = translationTypeId
+                _translationPickedByUser = True
                 TranslateForm()
                 ' Update selection
                 UpdateLanguagePopupSelection(e.Element.RootElement)
@@ -516,23 +522,31 @@ Public Class UserLoginDialog
 
     Private Sub TextEdit1_TextChanged(sender As Object, e As EventArgs) Handles txtUserName.TextChanged
         Dim textBoxFont As Font = txtUserName.Font
+        Dim oldFont As Font = _userNameFont
         If String.IsNullOrEmpty(txtUserName.Text) Then
-            txtUserName.Font = New Font(textBoxFont.FontFamily, textBoxFont.Size, FontStyle.Italic)
+            _userNameFont = New Font(textBoxFont.FontFamily, textBoxFont.Size, FontStyle.Italic)
         Else
-            txtUserName.Font = New Font(textBoxFont.FontFamily, textBoxFont.Size, FontStyle.Regular)
+            _userNameFont = New Font(textBoxFont.FontFamily, textBoxFont.Size, FontStyle.Regular)
         End If
+        txtUserName.Font = _userNameFont
+        oldFont?.Dispose()
     End Sub
 
     Private Sub TextEdit2_TextChanged(sender As Object, e As EventArgs) Handles txtPassword.TextChanged
         Dim textBoxFont As Font = txtPassword.Font
+        Dim oldFont As Font = _passwordFont
         If String.IsNullOrEmpty(txtPassword.Text) Then
-            txtPassword.Font = New Font(textBoxFont.FontFamily, textBoxFont.Size, FontStyle.Italic)
+            _passwordFont = New Font(textBoxFont.FontFamily, textBoxFont.Size, FontStyle.Italic)
         Else
-            txtPassword.Font = New Font(textBoxFont.FontFamily, textBoxFont.Size, FontStyle.Regular)
+            _passwordFont = New Font(textBoxFont.FontFamily, textBoxFont.Size, FontStyle.Regular)
         End If
+        txtPassword.Font = _passwordFont
+        oldFont?.Dispose()
     End Sub
 
     Private _translatedTextMap As New Dictionary(Of String, String)
+    Private _userNameFont As Font
+    Private _passwordFont As Font
     Private _initalized As Boolean
 
 

@@ -56,20 +56,20 @@ Public Class EmailForm
 
             If message Is Nothing Then
                 Me.mMessage = New MailMessage()
-                Me.mMessage.From = New MailAddress(.EmailAddress)
+                If Not String.IsNullOrEmpty(.EmailAddress) Then Me.mMessage.From = New MailAddress(.EmailAddress)
             Else
                 Me.mMessage = message
                 ' A passed-in sender is kept. The user's own address is used only when the message
                 ' has no From, or its address is empty.
-                If Me.mMessage.From Is Nothing OrElse Me.mMessage.From.Address = "" Then
+                If (Me.mMessage.From Is Nothing OrElse Me.mMessage.From.Address = "") AndAlso Not String.IsNullOrEmpty(.EmailAddress) Then
                     Me.mMessage.From = New MailAddress(.EmailAddress)
                 End If
             End If
 
             ' The From row stays hidden because the setter only shows it when the value is empty.
             ' It is shown again only when validation rejects the address.
-            Me.FromEmailAddres = Me.mMessage.From.ToString
-            Me.ToEmailAddress = Me.mMessage.To.ToString
+            Me.FromEmailAddres = If(Me.mMessage.From Is Nothing, "", Me.mMessage.From.ToString)
+            Me.ToEmailAddress = String.Join("; ", Me.mMessage.To.Select(Function(a) a.ToString).ToArray)
             Me.Subject = Me.mMessage.Subject
             Me.EmailBody = Me.mMessage.Body
 
@@ -352,6 +352,7 @@ Public Class EmailForm
         Try
             With Me.mMessage
                 .From = New MailAddress(Me.FromEmailAddres)
+                .To.Clear()
 
                 If Not Me.LoadRecipents(.To) Then
                     Me.MessageBoxShow("Invalid To Email address", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)

@@ -163,6 +163,7 @@ Public Class ErrorHandlerForm
         form.ErrorTitle = title
         form.ErrorMessage = errorMessage
         form.ShowDialog()
+        form.Dispose()
     End Sub
 
     ' Displays the message and exception in a dialog
@@ -178,6 +179,7 @@ Public Class ErrorHandlerForm
              + ex.InnerException.Message + Environment.NewLine + ex.InnerException.StackTrace
         End If
         form.ShowDialog(ex, Interfaces.IRenreLorError.ErrorDisplayStyle.Error_Dialog, messageToUser)
+        form.Dispose()
     End Sub
 
     ' Displays the exception in a dialog

@@ -263,13 +263,13 @@ Partial Public Class ErrorLogEdit
 				
 				' The cached AppUser is reused while its ID matches the selected user. Otherwise
 				' it is cleared for a blank selection or reopened.
-				If Not (.ID Is Nothing And Not IsDBNull(Me.AppUserId.Value)) _
+				If Not (.ID Is Nothing OrElse Not Me.AppUserId.HasValue) _
 					AndAlso CInt(.ID) = Me.AppUserId.Value Then
 
 					Return Me.mAppUser
 				End If
 
-				If Me.AppUserId = 0 Then
+				If Me.AppUserId.GetValueOrDefault() = 0 Then
 					.AddNew()
 				Else
 					Dim res As IMethodResult =	.OpenRecord(Me.AppUserId)
@@ -442,6 +442,7 @@ Partial Public Class ErrorLogEdit
 		' shown.
 		If OpenRecord(id) = False Then
 			Me.Close()
+			Me.ErrorLogEdit_FormClosed(Me, New FormClosedEventArgs(CloseReason.None))
 			Me.Dispose()
 			Exit Sub
 		End If

@@ -711,6 +711,10 @@ Namespace Exporting
                         Else
                             grid.ExportToPdf(fileName)
                         End If
+                    Case ".xml"
+                        ' The same XML writer as the grid control's own export, so both write
+                        ' the grid's data source with its schema.
+                        UIHelper.ExportDevExpressGridToXML(grid, fileName)
                     Case ".html", ".htm"
                         grid.ExportToHtml(fileName)
                     Case ".txt"
@@ -796,7 +800,7 @@ Namespace Exporting
                 Do While reader.Read
                     sb.Clear()
                     For i As Integer = 0 To reader.FieldCount - 1
-                        sb.Append(reader.GetValue(i).ToString)
+                        sb.Append(CsvField(reader.GetValue(i).ToString, separator))
                         If i < reader.FieldCount - 1 Then
                             sb.Append(separator)
                         End If
@@ -856,6 +860,13 @@ Namespace Exporting
                 sb.Append(row.Item(0).ToString)
             Next
             Return sb.ToString
+        End Function
+
+        Private Shared Function CsvField(value As String, separator As String) As String
+            If value.Contains(separator) OrElse value.Contains("""") OrElse value.Contains(vbCr) OrElse value.Contains(vbLf) Then
+                Return """" & value.Replace("""", """""") & """"
+            End If
+            Return value
         End Function
 #End Region
     End Class

@@ -16,6 +16,7 @@ Public Class FileFormatControl
     Public Overloads Overrides Sub Init(ByVal sysArgs As ISystemArguments)
         MyBase.Init(sysArgs)
         LoadListControls()
+        TokenListRefresh()
     End Sub
 
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _

@@ -249,10 +249,22 @@ Public Class FileImportExportControl
     Public Sub OpenSelectedFileAsync()
         If Trim(Me.FileName) <> "" Then
             If System.IO.File.Exists(Me.FileName) Then
-                Dim myThread As New Thread(AddressOf OpenSelectedFile)
-                myThread.Start()
+                Dim myThread As New Thread(AddressOf OpenFileByName)
+                myThread.Start(Me.FileName)
             End If
         End If
+    End Sub
+
+    Private Sub OpenFileByName(ByVal state As Object)
+        Try
+            Process.Start(CStr(state))
+        Catch ex As Exception
+            Me.BeginInvoke(New ShowOpenFileErrorCallback(AddressOf ShowOpenFileError), New Object() {ex.Message})
+        End Try
+    End Sub
+
+    Private Sub ShowOpenFileError(ByVal message As String)
+        Torvovia.WinUI.Helpers.MessageBoxHelper.MessageBoxShow(message, "Error Opening File", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
     End Sub
 
     ''' <summary>
@@ -587,6 +599,7 @@ Public Class FileImportExportControl
     Private Delegate Sub SetProgressVisibleCallback(ByVal value As Boolean)
     Private Delegate Sub AsyncEnableControlCallback(ByVal c As System.Windows.Forms.Control, ByVal enabled As Boolean)
     Private Delegate Sub UpdateProgressDeligate(ByVal progressCaption As String, ByVal progressValue As Integer)
+    Private Delegate Sub ShowOpenFileErrorCallback(ByVal message As String)
 #End Region
 
 End Class

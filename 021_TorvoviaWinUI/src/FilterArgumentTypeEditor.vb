@@ -36,14 +36,20 @@ Public Class FilterArgumentTypeEditor
         Next
 
         If value IsNot Nothing Then
-            lb.SelectedItem = value
+            lb.SelectedItem = value.GetType()
         End If
 
         ' DropDownControl returns only after the drop-down closes, so SelectedItem holds the
         ' user's choice. It is Nothing when no item is selected.
         editorService.DropDownControl(lb)
 
-        value = DirectCast(lb.SelectedItem, System.Type)
+        Dim selectedType As System.Type = DirectCast(lb.SelectedItem, System.Type)
+        ' Only a type that implements IFilterArguments can fill the property; any other choice
+        ' leaves the value unchanged.
+        If selectedType IsNot Nothing AndAlso GetType(IFilterArguments).IsAssignableFrom(selectedType) _
+            AndAlso (value Is Nothing OrElse value.GetType() IsNot selectedType) Then
+            value = System.Activator.CreateInstance(selectedType)
+        End If
 
         Return value
     End Function

@@ -85,10 +85,10 @@ Public Class FormSecurityView
     Private Function ObjectHasVisibleProperty(ByVal MyObject As Object) As Boolean
         Dim pi As System.Reflection.PropertyInfo
 
-        'Get enabled property info
-        pi = MyObject.GetType.GetProperty("Enabled")
+        'Get visible property info
+        pi = MyObject.GetType.GetProperty("Visible")
 
-        'Enabled property info is not nothing if property exists
+        'Visible property info is not nothing if property exists
         ObjectHasVisibleProperty = Not pi Is Nothing
 
     End Function
@@ -294,7 +294,7 @@ Public Class FormSecurityView
             tv.ExpandAll()
 
         Catch ex As Exception
-            'do nothing
+            mSysArgs.ShowErr(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
 
         End Try
 
@@ -1029,6 +1029,7 @@ Public Class FormSecurityView
                         ' Header nodes carry no tag and cannot hold security, so the cell is
                         ' forced back to False and nothing is stored.
                         e.Node.SetValue(CInt(TreeNodeColumnIndex.Disabled), False)
+                        mTrVwMainUpdating = False
                         Exit Sub
                     End If
 
@@ -1041,6 +1042,7 @@ Public Class FormSecurityView
                         ' Same rule as for Disabled. Here the incoming value is replaced instead
                         ' of setting the cell.
                         e.Value = False
+                        mTrVwMainUpdating = False
                         Exit Sub
                     End If
                     CellValueChangingUpdateFromNode(e, "Hidden", "Disabled")
@@ -1547,7 +1549,7 @@ Public Class FormSecurityView
                     Select Case Action
                         Case IObjectEvents.zalbeRexAction.Updated
                             'Find the node and "refresh" the node state
-                            If Not TrVwMain.FocusedNode.Tag Is Nothing Then
+                            If Not TrVwMain.FocusedNode Is Nothing AndAlso Not TrVwMain.FocusedNode.Tag Is Nothing Then
                                 'Save TreeListNode
                                 With CType(TrVwMain.FocusedNode.Tag, ObjectSecurityNode)
                                     ' The rebuild clears all nodes, so the focused node's identity
@@ -1572,7 +1574,8 @@ Public Class FormSecurityView
                         Case IObjectEvents.zalbeRexAction.Deleted
                             lngId = CType(Values, Integer)
                             objObjectSecurityMap = New ObjectSecurityMap(mSysArgs)
-                            ' The node is only refreshed when the map record can still be opened.
+                            ' When the map record can still be opened only its node is refreshed.
+                            ' Otherwise the whole tree is reloaded.
                             If objObjectSecurityMap.OpenRecord(lngId).Result = IMethodResult.MethodResultStatus.Found Then
                                 Dim MyNode As TreeListNode = TrVwMainFindNodeById(objObjectSecurityMap.ObjectSecurityId)
 
@@ -1581,6 +1584,9 @@ Public Class FormSecurityView
                                     'Update node state
                                     NodeStateRefresh(MyNode)
                                 End If
+                            Else
+                                'reload all objects
+                                TrVwMainLoadObjects()
                             End If
                     End Select
 

@@ -448,7 +448,7 @@ Public Class FormSecurityViewV2
     Private Sub AddFieldInfoObjects(ByVal myObject As Object, ByRef parentNode As TreeListNode, inheritingName As String)
         Dim aryFields() As FieldInfo
         aryFields = myObject.GetType.GetFields(BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance)
-        For i As Integer = 0 To UBound(aryFields) - 1
+        For i As Integer = 0 To UBound(aryFields)
             Dim myFI As FieldInfo = aryFields(i)
             If myFI.ReflectedType.IsClass Then
                 Dim myFIName = myFI.Name
@@ -877,7 +877,7 @@ Public Class FormSecurityViewV2
             ' overwriting it.
             Dim myStream As New System.IO.FileStream(fileName, IO.FileMode.Create)
 
-            Using myWriter As New XmlTextWriter(myStream, Encoding.ASCII)
+            Using myWriter As New XmlTextWriter(myStream, Encoding.UTF8)
                 myWriter.Formatting = Formatting.Indented
                 myDataSet.WriteXml(myWriter)
             End Using

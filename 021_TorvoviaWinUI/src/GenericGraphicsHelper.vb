@@ -12,6 +12,7 @@ Imports DevExpress.XtraEditors.Repository
 ''' A helper class for Graphics manipulation for Generic Object usage
 ''' </summary>
 Public Class GenericGraphicsHelper
+  Implements IDisposable
 
   ''' <summary>
   ''' Selects which data type to control map CalculateMaxCaptionWidth measures against.
@@ -50,12 +51,14 @@ Public Class GenericGraphicsHelper
 
   Private mMeasureGraphics As Graphics
   Private mStdFont As Font
+  Private mMeasureButton As Button
 
   Private Sub MeasureGraphicsInit()
     mStdFont = New Font("Tahoma", 8.25)
-    ' Measuring uses a throwaway button's graphics in pixel units, so widths match the real
+    ' Measuring uses an unshown button's graphics in pixel units, so widths match the real
     ' controls only while they use this same font.
-    mMeasureGraphics = New Button().CreateGraphics
+    mMeasureButton = New Button()
+    mMeasureGraphics = mMeasureButton.CreateGraphics
     mMeasureGraphics.PageUnit = GraphicsUnit.Pixel
   End Sub
 
@@ -193,7 +196,7 @@ Public Class GenericGraphicsHelper
       ' The first three characters of the hint pick the drop-down kinds; every other hint must
       ' match a whole name below.
       If .UIHint.Length > 0 Then
-        Select Case .UIHint.Substring(0, 3)
+        Select Case Mid(.UIHint, 1, 3)
           Case "DDL"
             .LabelIsRequired = True
             ' Drop-down lists always take 312 pixels, whatever width was measured for the item.
@@ -752,6 +755,21 @@ Public Class GenericGraphicsHelper
   ''' </summary>
   Public Sub New()
     MeasureGraphicsInit()
+  End Sub
+
+  Public Sub Dispose() Implements IDisposable.Dispose
+    If mMeasureGraphics IsNot Nothing Then
+      mMeasureGraphics.Dispose()
+      mMeasureGraphics = Nothing
+    End If
+    If mStdFont IsNot Nothing Then
+      mStdFont.Dispose()
+      mStdFont = Nothing
+    End If
+    If mMeasureButton IsNot Nothing Then
+      mMeasureButton.Dispose()
+      mMeasureButton = Nothing
+    End If
   End Sub
 
 End Class

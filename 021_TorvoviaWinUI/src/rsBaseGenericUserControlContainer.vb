@@ -137,7 +137,7 @@ Public Class rsBaseGenericUserControlContainer
     ''' </summary>
     Public Sub Init(ByVal sysArgs As Torvovia.Interfaces.ISystemArguments)
 
-        GenericGraphicsHelper = New GenericGraphicsHelper
+        If GenericGraphicsHelper Is Nothing Then GenericGraphicsHelper = New GenericGraphicsHelper
         InitCommon(sysArgs)
 
     End Sub
@@ -155,6 +155,14 @@ Public Class rsBaseGenericUserControlContainer
 
     Public Sub Close()
         Dispose()
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso GenericGraphicsHelper IsNot Nothing Then
+            GenericGraphicsHelper.Dispose()
+            GenericGraphicsHelper = Nothing
+        End If
+        MyBase.Dispose(disposing)
     End Sub
 
     ''' <summary>

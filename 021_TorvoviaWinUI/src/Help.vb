@@ -139,13 +139,13 @@ Public Class Help
         CreateXmlDoc()
 
         xmlDoc.Load(DYNAMIC_HELP_XML)
-        ' ReDim gives Count+1 slots and iCount is incremented before use. Index 0 therefore stays
-        ' a default HelpTopic. For example, 3 topics give an array of 4 with entries in 1 to 3.
-        ReDim lResults(xmlDoc.SelectNodes("help/topic").Count)
+        ' ReDim gives Count slots and iCount is incremented before use, so each topic goes to
+        ' iCount - 1. For example, 3 topics give an array of 3 with entries in 0 to 2.
+        ReDim lResults(xmlDoc.SelectNodes("help/topic").Count - 1)
 
         For Each xmlNode As XmlNode In xmlDoc.SelectNodes("help/topic")
             iCount += 1
-            lResults(iCount) = New HelpTopic(xmlNode.SelectSingleNode("@page").Value, xmlNode.SelectSingleNode("@FQFN").Value)
+            lResults(iCount - 1) = New HelpTopic(xmlNode.SelectSingleNode("@page").Value, xmlNode.SelectSingleNode("@FQFN").Value)
         Next
 
         Return lResults

@@ -25,6 +25,9 @@ Namespace Helpers
             End If
             'remove illegal windows and web characters, you shouldn't need to do that server side just client side
             value = Regex.Replace(value, "[^a-z0-9\-]", "")
+            Do While value.IndexOf("--") > -1
+                value = value.Replace("--", "-")
+            Loop
 
             'restrict the length
             If value.Length > 50 Then

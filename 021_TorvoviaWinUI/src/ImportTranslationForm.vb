@@ -153,7 +153,9 @@ Public Class ImportTranslationForm
         Dim lstTrTypes As List(Of TranslationType) = New TranslationType(mSysArgs).ListAsTranslationTypes()
         Dim lsTranslations As New ImportableTranslations
 
-        For Each strLanguage As String In CType(cboLanguages.Properties.DataSource, List(Of String))
+        For Each langItem As DevExpress.XtraEditors.Controls.CheckedListBoxItem In cboLanguages.Properties.GetItems()
+            If langItem.CheckState <> System.Windows.Forms.CheckState.Checked Then Continue For
+            Dim strLanguage As String = CStr(langItem.Value)
             ' The heading must match a culture's English name exactly; the first culture found
             ' wins.
             Dim ci As System.Globalization.CultureInfo = GetCultureInfo(strLanguage)
@@ -234,8 +236,8 @@ Public Class ImportTranslationForm
         For Each c As DataRow In tMessages.Rows
             Dim englishText = NzStr(c.Item(englishFieldName))
             If Not String.IsNullOrEmpty(englishText) Then
-                If dcLookup.ContainsKey(englishText) Then
-                    c.Item(enumKeyFieldName) = dcLookup.Item(englishText)
+                If dcLookup.ContainsKey(StringToKey(englishText)) Then
+                    c.Item(enumKeyFieldName) = dcLookup.Item(StringToKey(englishText))
                 Else
                     c.Item(enumKeyFieldName) = String.Empty
                 End If

@@ -21,7 +21,11 @@ Public Class ImportTranslationsDataSetForm
             Return
         End If
         Try
-            If mSysArgs IsNot Nothing Then mSysArgs.CoreApp.ObjectWalker.Walk(Me, String.Empty)
+            If mSysArgs Is Nothing Then
+                MessageBoxShowErr("Import is not available without system arguments.")
+                Return
+            End If
+            mSysArgs.CoreApp.ObjectWalker.Walk(Me, String.Empty)
             Dim ImportDSResult As IMethodResult
             ImportDSResult = mSysArgs.CoreApp.ObjectWalker.ImportTranslationDataSet(rsTranslationFile.FileName)
             ' Any status other than MrsOK is treated as a failure and shows the result's
@@ -33,7 +37,11 @@ Public Class ImportTranslationsDataSetForm
             End If
         Catch ex As Exception
             ' Exceptions are reported here and the form stays open.
-            mSysArgs.ShowErr(Me, ex)
+            If mSysArgs IsNot Nothing Then
+                mSysArgs.ShowErr(Me, ex)
+            Else
+                MessageBoxShowErr(ex.Message)
+            End If
         End Try
     End Sub
 End Class

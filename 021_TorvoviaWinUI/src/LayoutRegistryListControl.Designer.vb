@@ -179,7 +179,7 @@ Partial Class LayoutRegistryListControl
         'colLastUpdatedByAppUserIDName
         '
         Me.colLastUpdatedByAppUserIDName.Caption = "Updated By"
-        Me.colLastUpdatedByAppUserIDName.FieldName = "AppUserId"
+        Me.colLastUpdatedByAppUserIDName.FieldName = "LastUpdatedByAppUserID"
         Me.colLastUpdatedByAppUserIDName.Name = "colLastUpdatedByAppUserIDName"
         Me.colLastUpdatedByAppUserIDName.VisibleIndex = -1
         Me.colLastUpdatedByAppUserIDName.Width = 1000

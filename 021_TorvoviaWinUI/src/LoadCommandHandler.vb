@@ -59,6 +59,7 @@ Public Class LoadCommandHandler
               Dim result As IMethodResult = rep.OpenRecord(key)
               If result.Result <> IMethodResult.MethodResultStatus.Success Then
                 Me.mSysArgs.ShowErr(Me, result)
+                Exit Select
               End If
               Dim aReport As New DevExpress.XtraReports.UI.XtraReport
               ReportDesigner.LoadLayout(aReport, rep.LayoutXML)
@@ -108,6 +109,7 @@ Public Class LoadCommandHandler
         End Try
       End If
     End With
+    fDialog.Dispose()
     fDialog = Nothing
   End Sub
 

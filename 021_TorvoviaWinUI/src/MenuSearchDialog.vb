@@ -64,7 +64,7 @@ Public Class MenuSearchDialog
 
         ary = Split(WordsToSearchFor, " ")
         For i = 0 To ary.Length - 1
-            words.Add(ary(i))
+            If ary(i) <> "" Then words.Add(ary(i))
         Next
         Return words
 
@@ -205,7 +205,7 @@ Public Class MenuSearchDialog
                 ' Each word becomes a lookahead, so a node matches only if every word appears,
                 ' each at the start of a word, in any order. For example, "sales month" gives
                 ' "(?=.*\bsales)(?=.*\bmonth)".
-                srchStr += String.Format("(?=.*\b{0})", lStr.ToLower)
+                srchStr += String.Format("(?=.*\b{0})", System.Text.RegularExpressions.Regex.Escape(lStr.ToLower))
             Next
             Dim m As System.Text.RegularExpressions.MatchCollection
             sTreeNodes = CStr(curTreeNode.GetValue(treeList.Columns("ReportName")))
@@ -216,7 +216,7 @@ Public Class MenuSearchDialog
 
                 ' The tag is the node info that the click handler casts back to
                 ' ReportMenuControl.ReportNodeInfo.
-                gList.Add(New SearchItem() With {.RelevanceCount = m.Count, .Caption = sTreeNodes, .Tag = reportMenu.GetReportNodeInfo(curTreeNode)})
+                gList.Add(New SearchItem() With {.RelevanceCount = words.Count, .Caption = sTreeNodes, .Tag = reportMenu.GetReportNodeInfo(curTreeNode)})
             End If
         Next
 

@@ -383,7 +383,9 @@ Public Class MinAppLogListControl
             Else
                 ' Raises a Delete event with the deleted ids for every list listening to
                 ' ObjectEvents.
-                mSysArgs.ObjectEvents.ObjectChanged(Me.BusinessObject.GetType.Name, IObjectEvents.zalbeRexAction.Delete, lRecords)
+                ' Raised as "AppLog", the name the AppLog lists match, so every list of these
+                ' records drops the deleted rows.
+                mSysArgs.ObjectEvents.ObjectChanged("AppLog", IObjectEvents.zalbeRexAction.Delete, lRecords)
 
                 'introduced to ensure events have been processed review in 2021
                 System.Threading.Thread.Sleep(1000)
@@ -598,7 +600,7 @@ Public Class MinAppLogListControl
             End If
 
             Select Case ObjectType
-                Case "AppLog"
+                Case "AppLog", "AppLogMin"
                     Select Case Action
                         Case IObjectEvents.zalbeRexAction.Add, IObjectEvents.zalbeRexAction.Changed
 

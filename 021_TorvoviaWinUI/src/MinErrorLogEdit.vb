@@ -251,6 +251,7 @@ Public Class MinErrorLogEdit
         Try
             cancel = Not SaveRecord()
         Catch ex As Exception
+            cancel = True
             mSysArgs.ShowErr(System.Reflection.MethodBase.GetCurrentMethod().Name, ex)
         End Try
     End Sub
@@ -373,6 +374,8 @@ Public Class MinErrorLogEdit
         ' callers must not use it afterwards.
         If Not OpenRecord(id) Then
             Close()
+            ' FormClosed never fires for a form that was not shown, so its release runs here.
+            ErrorLogEdit_FormClosed(Me, New FormClosedEventArgs(CloseReason.None))
             Dispose()
             Return
         End If

@@ -127,9 +127,10 @@ Public Class MinErrorLogListControl
             _appUser.AddNew()
          End If
          With _appUser
-            If (.ID Is Nothing And Not IsDBNull(AppUserId.Value)) OrElse CInt(.ID) <> AppUserId.Value Then
+            Dim chosenId As Integer = If(AppUserId, 0)
+            If (.ID Is Nothing AndAlso chosenId <> 0) OrElse (.ID IsNot Nothing AndAlso CInt(.ID) <> chosenId) Then
                'Open record if ID changed or not loaded but AppUserId valid
-               If AppUserId = 0 Then
+               If chosenId = 0 Then
                   'New record Null chosen
                   .AddNew()
                Else

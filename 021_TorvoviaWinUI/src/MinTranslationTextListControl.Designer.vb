@@ -124,7 +124,7 @@
         '
         'CheckEditHideDeleted
         '
-        Me.CheckEditHideDeleted.Location = New System.Drawing.Point(4530, 4)
+        Me.CheckEditHideDeleted.Location = New System.Drawing.Point(863, 4)
         '
         'loadingGroup
         '

@@ -295,7 +295,7 @@ Public Class MinTranslationTextListControl
             'Set default values for new rows
             Dim m As TranslationText.FetchListQuery.Model
             m = CType(CType(sender, GridView).GetRow(e.RowHandle), TranslationText.FetchListQuery.Model)
-            m = New TranslationText.FetchListQuery.Model
+            If IsNothing(m) Then m = New TranslationText.FetchListQuery.Model
             m.TranslationTextId = -1
             If TranslationTypeId <> 0 Then
                 m.TranslationTypeId = TranslationTypeId
@@ -487,8 +487,8 @@ Public Class MinTranslationTextListControl
 
                 Select Case ParentKeyColumnName
                     Case "TranslationTypeID"
-                        aGrid.Columns("TranslationTypeID").Visible = False
-                        aGrid.Columns("Translation Type").Visible = False
+                        aGrid.Columns("TranslationTypeId").Visible = False
+                        aGrid.Columns("TranslationTypeDescription").Visible = False
                 End Select
 
                 VisibleColumnIndexesReset()

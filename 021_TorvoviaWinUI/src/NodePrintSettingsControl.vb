@@ -229,8 +229,9 @@ Public Class NodePrintSettingsControl
         With nm
             ' The default description is the text before the first "@". IndexOf gives its position
             ' n, and Substring(0, n) keeps those n characters. An e-mail with no "@", or an empty
-            ' one, gives -1 and Substring throws.
-            .EditValue = NodePrintChildAccountEmail.Substring(0, NodePrintChildAccountEmail.IndexOf("@"))
+            ' one, gives -1 and the whole e-mail is used instead.
+            Dim atPos As Integer = NodePrintChildAccountEmail.IndexOf("@")
+            .EditValue = If(atPos >= 0, NodePrintChildAccountEmail.Substring(0, atPos), NodePrintChildAccountEmail)
             .Location = New System.Drawing.Point(40, 20)
             ' Only OK is offered, so the description is whatever the box holds when it closes.
             XtraDialog.Show(nm, "API Key Description", MessageBoxButtons.OK)

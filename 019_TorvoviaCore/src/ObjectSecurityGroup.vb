@@ -475,7 +475,7 @@ Partial Public Class ObjectSecurityGroup
         ' AnsiString.
         MyDb.AddInParameter(MyDbCommand, DISPLAY_FIELDNAME, DbType.AnsiString, Me.ObjectSecurityGroupName)
         'User defined fields
-        MyDb.AddInParameter(MyDbCommand, "DeletedDate", DbType.Date, Me.DeletedDate)
+        MyDb.AddInParameter(MyDbCommand, "DeletedDate", DbType.DateTime, Me.DeletedDate)
 
         ''Concurrency
         '    'add the Concurrency timestamp parameter
@@ -1150,7 +1150,11 @@ Partial Public Class ObjectSecurityGroup
         For Each i In items
             i.Clone()
             i.ObjectSecurityGroupId = destinationSecurityGroupId
-            i.SaveRecord(False)
+            Dim saveResult As IMethodResult = i.SaveRecord(False)
+            If saveResult.Result <> IMethodResult.MethodResultStatus.Ok Then
+                errMsg = "Unable to copy a security item to the destination group."
+                Return False
+            End If
         Next
 
         Return True

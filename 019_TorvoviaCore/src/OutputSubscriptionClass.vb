@@ -743,28 +743,29 @@ Partial Public Class OutputSubscription
 				End If
 
 				Try
-					Dim MyDbCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
+					Using MyDbCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
 
-					If Data.ExecuteNonQuery(mSysArgs, mDbTransaction, MyDbCommand) = 0 Then
-						ReOpenRequired = True
-						Return New MethodResult(IMethodResult.MethodResultStatus.RecordModifiedByOtherUser)
-					End If
+						If Data.ExecuteNonQuery(mSysArgs, mDbTransaction, MyDbCommand) = 0 Then
+							ReOpenRequired = True
+							Return New MethodResult(IMethodResult.MethodResultStatus.RecordModifiedByOtherUser)
+						End If
 
-					If mbIsNew Then
-						mDataRow("OutputSubscriptionId") = CInt(mDb.GetParameterValue(MyDbCommand, "ReturnId"))
-					End If
+						If mbIsNew Then
+							mDataRow("OutputSubscriptionId") = CInt(mDb.GetParameterValue(MyDbCommand, "ReturnId"))
+						End If
 
-					If "ConcurTimeStamp".Length > 0 Then
-						mDataRow("ConcurTimeStamp") = mDb.GetParameterValue(MyDbCommand, "ConcurTimeStamp")
-					End If
+						If "ConcurTimeStamp".Length > 0 Then
+							mDataRow("ConcurTimeStamp") = mDb.GetParameterValue(MyDbCommand, "ConcurTimeStamp")
+						End If
 
-					SaveRecordAudit(AuditType)
-					mDataRow.AcceptChanges()
-					If broadCastEvents Then Broadcast(AuditType, ID)
+						SaveRecordAudit(AuditType)
+						mDataRow.AcceptChanges()
+						If broadCastEvents Then Broadcast(AuditType, ID)
 
-					OldId = ID
-					mbIsNew = False
-					result.Result = IMethodResult.MethodResultStatus.Success
+						OldId = ID
+						mbIsNew = False
+						result.Result = IMethodResult.MethodResultStatus.Success
+					End Using
 				Catch ex As Exception
 					result = New MethodResult("Error Saving Output Subscription", ex)
 				End Try
@@ -2120,10 +2121,11 @@ Partial Public Class OutputSubscription
 
 		Try
 
-			Dim db_command As DbCommand = db.GetSqlStringCommand(sSQL)
-			db.AddInParameter(db_command, "RadProcessID", DbType.Guid, radProcessID)
-			db.AddInParameter(db_command, "DeletedDate", DbType.DateTime, Constants.EmptyDateValue)
-			datTable = Data.ExecuteDataTable(mSysArgs, mDbTransaction, db_command)
+			Using db_command As DbCommand = db.GetSqlStringCommand(sSQL)
+				db.AddInParameter(db_command, "RadProcessID", DbType.Guid, radProcessID)
+				db.AddInParameter(db_command, "DeletedDate", DbType.DateTime, Constants.EmptyDateValue)
+				datTable = Data.ExecuteDataTable(mSysArgs, mDbTransaction, db_command)
+			End Using
 
 			For Each datRow As DataRow In datTable.Rows
 				obj = New OutputSubscription(mSysArgs, mDbTransaction)
@@ -2209,7 +2211,7 @@ Partial Public Class OutputSubscription
 				End If
 
 			Case Constants.DeliveryMethodIndex.Ftp
-				If FTPAccessId = 0 Then
+				If FTPAccessId <= 0 Then
 					result.Add(New ValidateRecordResult("FTPAccessId", "FTP details must be specified."))
 				End If
 

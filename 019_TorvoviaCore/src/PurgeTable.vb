@@ -639,10 +639,10 @@ Partial Public Class PurgeTable
         With args
             .ClearFilterParameters()
 
-            .PurgeTableName = PurgeTableName
+            .PurgeTablePrimaryKey = PurgeTablePrimaryKey
             .Id("<>") = CInt(ID)
         End With
-        ' Counts other rows with the same name. This record's own ID is excluded so an update
+        ' Counts other rows with the same Primary Key. This record's own ID is excluded so an update
         ' does not clash with itself. A new record has ID 0, so every matching row counts.
         If RecordCount(args) > 0 Then errors.Add(New ValidateRecordResult("PurgeTablePrimaryKey", "A record with this Primary Key already exists.  Note: Check for any deleted record(s) which may conflict and reactivate if necessary."))
 

@@ -352,7 +352,7 @@ Partial Public Class ReportCriteriaControl
     Get
       Dim controlFilterArguments As New ReportCriteriaControlFilterArgument(mSysArgs, mDbTransaction)
       Return controlFilterArguments.ListAsReportCriteriaControlFilterArgumentsByReportCriteriaControlId(
-        CType(ID, System.Guid), CreatedDateTime
+        CType(ID, System.Guid), System.DateTime.Now
       )
     End Get
   End Property
@@ -869,6 +869,7 @@ Partial Public Class ReportCriteriaControl
   '******************************************************************************
   Public Overrides Function DeleteAllRecords() As IMethodResult
     Dim args As New FilterArguments()
+    args.ClearFilterParameters()
     Return DeleteRecordsByFilterArguments(args, False, False)
   End Function
 
@@ -1113,7 +1114,7 @@ Partial Public Class ReportCriteriaControl
   End Function
 
   Public Function ListAsReportCriteriaControls() As List(Of ReportCriteriaControl)
-    Return ListAsReportCriteriaControls(Nothing)
+    Return ListAsReportCriteriaControls(New FilterArguments())
   End Function
 
   Private Function ListAsReportCriteriaControls(ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As List(Of ReportCriteriaControl)

@@ -841,7 +841,7 @@ Partial Public Class ScheduleTimeUnit
                         If broadCastEvents Then Me.Broadcast(action, value)
                         methodResult = New MethodResult(IMethodResult.MethodResultStatus.Successful)
                     Catch ex As System.Exception
-                        ' A SqlException with this error code gets its message rewritten by
+                        ' A SqlException with this error number gets its message rewritten by
                         ' CoreApplication.CreateForeignKeyConstraintErrorMessage. Any other
                         ' exception gets the generic delete message. Both return a result rather
                         ' than rethrowing.

@@ -654,9 +654,9 @@ Partial Public Class Subscription
                         If result.Result <> IMethodResult.MethodResultStatus.Success Then
                             Return result
                         End If
-                        ' True is passed for ignoreWarnings, so the child-count warnings from
-                        ' DeleteRecordOK do not stop this path. Only an error message would.
-                        result = DeleteRecordOK(value, True)
+                        ' The caller's ignoreWarnings is passed, so child-count warnings from
+                        ' DeleteRecordOK stop this path unless warnings are ignored.
+                        result = DeleteRecordOK(value, ignoreWarnings)
                         ' Don't Delete Parent if warnings have been generated and ignore warnings is false.
                         If result.Result <> IMethodResult.MethodResultStatus.Success Then
                             Return result
@@ -1435,11 +1435,12 @@ Partial Public Class Subscription
         Dim db As Microsoft.Practices.EnterpriseLibrary.Data.Database = CType(Me.mSysArgs, SystemArguments).Db
 
         Try
-            Dim cmd As System.Data.Common.DbCommand = db.GetSqlStringCommand(strSQL)
-            db.AddInParameter(cmd, "SubscriptionId", DbType.Int32, subscriptionId)
-            ' MAX over no matching rows yields NULL, which is returned as EmptyDateValue. The
-            ' result is never Nothing.
-            Return Data.ExecuteScalar(Of Date)(Me.mSysArgs, mDbTransaction, cmd, Constants.EmptyDateValue) ' Replace null with Minimum Record Date
+            Using cmd As System.Data.Common.DbCommand = db.GetSqlStringCommand(strSQL)
+                db.AddInParameter(cmd, "SubscriptionId", DbType.Int32, subscriptionId)
+                ' MAX over no matching rows yields NULL, which is returned as EmptyDateValue. The
+                ' result is never Nothing.
+                Return Data.ExecuteScalar(Of Date)(Me.mSysArgs, mDbTransaction, cmd, Constants.EmptyDateValue) ' Replace null with Minimum Record Date
+            End Using
 
         Catch ex As Exception
 
@@ -1529,39 +1530,40 @@ Partial Public Class Subscription
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 Else
                     Try
-                        Dim dbCmd As DbCommand = SaveRecordDbCommandCreate(mDb, Me.mbIsNew)
-                        ' Zero affected rows means the statement matched nothing. An update
-                        ' matches only when both the original key and the loaded time stamp
-                        ' still agree with the table, so a row changed or removed by another
-                        ' writer lands here. ReOpenRequired tells the caller to reload before
-                        ' trying again.
-                        If Data.ExecuteNonQuery(Me.mSysArgs, mDbTransaction, dbCmd) = 0 Then
-                            ' Record was changed or removed by another user.
-                            Me.ReOpenRequired = True
-                            Return New MethodResult(IMethodResult.MethodResultStatus.ConcurrencyFail)
-                        End If
-                        If Me.mbIsNew Then
-                            ' Only an insert takes its key from ReturnId. An update keeps the
-                            ' ID already in the row.
-                            mDataRow(FieldNames.ID) = CInt(mDb.GetParameterValue(dbCmd, "ReturnId"))
-                        End If
-                        If FieldNames.ConcurTimeStamp.Length > 0 Then
-                            mDataRow(FieldNames.ConcurTimeStamp) = mDb.GetParameterValue(dbCmd, "ConcurTimeStamp")
-                        End If
-                        ' The audit runs before AcceptChanges, while the row still holds its
-                        ' change state.
-                        SaveRecordAudit(action)
-                        ' AcceptChanges clears the pending changes so HasChanges is False
-                        ' until the next edit.
-                        mDataRow.AcceptChanges()
-                        If broadCastEvents Then
-                            Broadcast(action, Me.ID)
-                        End If
-                        ' OldId now matches the saved key, so later updates and time stamp
-                        ' checks target this row.
-                        Me.OldId = Me.ID
-                        Me.mbIsNew = False
-                        lMethodResult.Result = IMethodResult.MethodResultStatus.Success
+                        Using dbCmd As DbCommand = SaveRecordDbCommandCreate(mDb, Me.mbIsNew)
+                            ' Zero affected rows means the statement matched nothing. An update
+                            ' matches only when both the original key and the loaded time stamp
+                            ' still agree with the table, so a row changed or removed by another
+                            ' writer lands here. ReOpenRequired tells the caller to reload before
+                            ' trying again.
+                            If Data.ExecuteNonQuery(Me.mSysArgs, mDbTransaction, dbCmd) = 0 Then
+                                ' Record was changed or removed by another user.
+                                Me.ReOpenRequired = True
+                                Return New MethodResult(IMethodResult.MethodResultStatus.ConcurrencyFail)
+                            End If
+                            If Me.mbIsNew Then
+                                ' Only an insert takes its key from ReturnId. An update keeps the
+                                ' ID already in the row.
+                                mDataRow(FieldNames.ID) = CInt(mDb.GetParameterValue(dbCmd, "ReturnId"))
+                            End If
+                            If FieldNames.ConcurTimeStamp.Length > 0 Then
+                                mDataRow(FieldNames.ConcurTimeStamp) = mDb.GetParameterValue(dbCmd, "ConcurTimeStamp")
+                            End If
+                            ' The audit runs before AcceptChanges, while the row still holds its
+                            ' change state.
+                            SaveRecordAudit(action)
+                            ' AcceptChanges clears the pending changes so HasChanges is False
+                            ' until the next edit.
+                            mDataRow.AcceptChanges()
+                            If broadCastEvents Then
+                                Broadcast(action, Me.ID)
+                            End If
+                            ' OldId now matches the saved key, so later updates and time stamp
+                            ' checks target this row.
+                            Me.OldId = Me.ID
+                            Me.mbIsNew = False
+                            lMethodResult.Result = IMethodResult.MethodResultStatus.Success
+                        End Using
                     Catch ex As Exception
                         ' Database exceptions are returned as a failed result rather than
                         ' thrown. ReOpenRequired stays False in that case.

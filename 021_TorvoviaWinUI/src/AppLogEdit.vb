@@ -48,7 +48,7 @@ Public Class AppLogEdit
         End Try
     End Sub
 
-    Private Sub AppLogEdit_IdChanged(ByVal value As Object) Handles Me.IdChanged
+    Private Sub AppLogEdit_IdChanged(ByVal value As Object) Handles AppLogLayoutEditControl1.IdChanged
 
         Try
             BaseTabsRefresh()
@@ -146,8 +146,8 @@ Public Class AppLogEdit
         EditRecordControl.Init(New AppLog(sysArgs))
         objObjectEvents = sysArgs.ObjectEvents
 
-        ' The form is added to Application.Forms when it is built. It is removed only in
-        ' FormClosed.
+        ' The form is added to Application.Forms when it is built. It is removed in FormClosed,
+        ' or in OpenForm when the record fails to open.
         Torvovia.WinUI.Application.Forms.Add(Me)
 
     End Sub
@@ -182,6 +182,7 @@ Public Class AppLogEdit
                 ' If the record fails to open, the form is closed and disposed without being
                 ' shown. Callers must not use it afterwards.
                 Me.Close()
+                Torvovia.WinUI.Application.Forms.Remove(Me)
                 Me.Dispose()
                 Exit Sub
             End If

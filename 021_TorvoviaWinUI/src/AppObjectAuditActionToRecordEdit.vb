@@ -406,17 +406,15 @@ Public Class AppObjectAuditActionToRecordEdit
                 Case IMethodResult.MethodResultStatus.ConcurrencyError
                     ' Concurrency error?
                     Dim rslt As DialogResult = MessageBoxShow(mMethodResult.ErrorMessage & vbNewLine & "Re-open this record now?", Me.Text, MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
-                    ' On OK, a second form is opened on the same Id, and this method carries on
-                    ' with the code that follows the Select.
+                    ' On OK, a second form is opened on the same Id, and this save reports failure.
                     If rslt = DialogResult.OK Then
                         ' Open a new form
                         With New AppObjectAuditActionToRecordEdit(mSysArgs)
                             .OpenForm(CInt(Id))
                             .Text = "Re-opened: " & .Text
                         End With
-                    Else
-                        Return False
                     End If
+                    Return False
 
                 Case IMethodResult.MethodResultStatus.Success ' Success
 

@@ -103,8 +103,8 @@ Public Class AppUserConnectionListControl
 
             With Me.mAppUser
                 ' The record is reopened only when the cached ID differs from the selected user.
-                If (.ID Is Nothing And Not IsDBNull(AppUserID.Value)) OrElse Not CInt(.ID) = AppUserID.Value Then
-                    If AppUserID = 0 Then
+                If (.ID Is Nothing AndAlso AppUserID IsNot Nothing) OrElse Not CInt(.ID) = If(AppUserID, 0) Then
+                    If If(AppUserID, 0) = 0 Then
                         .AddNew()
                     Else
                         Dim m As IMethodResult = .OpenRecord(AppUserID)
@@ -683,10 +683,10 @@ Public Class AppUserConnectionListControl
 
 
                         ' Shows the short day name, day, short month name and two-digit year, then
-                        ' two spaces and the time. hh is the 12-hour clock, and no AM/PM marker is
-                        ' shown.
-                        .Columns("Created Date Time").DisplayFormat.FormatString = "ddd d MMM yy  hh:mm"
-                        .Columns("Last Activity").DisplayFormat.FormatString = "ddd d MMM yy  hh:mm"
+                        ' two spaces and the time. HH is the 24-hour clock, so no AM/PM marker is
+                        ' needed.
+                        .Columns("Created Date Time").DisplayFormat.FormatString = "ddd d MMM yy  HH:mm"
+                        .Columns("Last Activity").DisplayFormat.FormatString = "ddd d MMM yy  HH:mm"
                         UIHelper.XtraGridViewSetAllGridColumnAlignsByDataType(GridView)
                         .BestFitColumns()
                         ' The saved layout is applied after the defaults set above.

@@ -121,6 +121,7 @@ Public Class AppUserGroupEdit
         ' This call is required by the designer.
         InitializeComponent()
         If businessObject Is Nothing Then Throw New ArgumentNullException("businessObject", "businessObject is null.")
+        DataObject = businessObject
         ' Add any initialization after the InitializeComponent() call.
         NewCommon(businessObject.SysArgs, listSource)
     End Sub
@@ -302,7 +303,11 @@ Public Class AppUserGroupEdit
     Public Overloads Sub OpenForm(id As Integer, defaultValueList As List(Of DefaultValue))
         Me.DefaultValues = defaultValueList
         ' A record that fails to open closes and disposes the form instead of showing it.
-        If OpenRecord(id) = False Then Me.Close() : Me.Dispose() : Return
+        If OpenRecord(id) = False Then
+            ' Close raises no FormClosed on a form that was never shown, so its handler runs here.
+            If Not Me.IsHandleCreated Then AppUserGroupEdit_FormClosed(Me, New FormClosedEventArgs(CloseReason.None))
+            Me.Close() : Me.Dispose() : Return
+        End If
         BaseTabsRefresh()
         Me.Show()
     End Sub
@@ -398,8 +403,7 @@ Public Class AppUserGroupEdit
                     Return False
                 Case IMethodResult.MethodResultStatus.ConcurrencyIssue
                     ' Cancel returns False and leaves this form dirty. OK opens a second form on
-                    ' the same key, then falls through to the post-save steps below, and this call
-                    ' returns True.
+                    ' the same key, and this call also returns False.
                     If MessageBoxShow(String.Concat(mr.ErrorMessage, vbCrLf, "Re-open this record now?"), Me.Text, MessageBoxButtons.OKCancel, MessageBoxIcon.Question) = DialogResult.OK Then
                         ' Dropping f only clears the local reference. NewCommon has already added
                         ' the new form to Application.Forms.
@@ -407,6 +411,7 @@ Public Class AppUserGroupEdit
                         f.OpenForm(Id)
                         f.Text = "Re-opened: " & f.Text
                         f = Nothing
+                        Return False
                     Else
                         Return False
                     End If

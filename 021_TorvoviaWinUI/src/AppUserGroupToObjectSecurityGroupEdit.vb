@@ -377,7 +377,7 @@ Public Class AppUserGroupToObjectSecurityGroupEdit
                         mSysArgs.ShowErr(Me, methodResult)
                         Return False
                     ' OK opens a second window on the current Id with the stored data, leaving
-                    ' this form's edits as they are. Cancel returns False.
+                    ' this form's edits as they are. Either choice returns False.
                     Case IMethodResult.MethodResultStatus.WriteConflict
                         Dim result As Windows.Forms.DialogResult = Me.MessageBoxShow(methodResult.ErrorMessage & vbNewLine & _
                                                 "Re-open this record now?", Me.Text, MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
@@ -386,9 +386,8 @@ Public Class AppUserGroupToObjectSecurityGroupEdit
                                 Call .OpenForm(Id)
                                 .Text = "Re-opened: " & .Text
                             End With
-                        Else
-                            Return False
                         End If
+                        Return False
                     Case IMethodResult.MethodResultStatus.OK
                     Case Else
                         mSysArgs.ShowErr(Me, methodResult)

@@ -912,6 +912,9 @@ Public Class AppUserGroupToObjectSecurityGroupListControl
                                 If result.Result <> Interfaces.IMethodResult.MethodResultStatus.Successful Then
                                     Throw New ApplicationException("Unable to add user to user group (save err): " & result.ErrorMessage)
                                 End If
+                            Case Else
+                                mSysArgs.ShowErr(Me, result)
+                                Exit Sub
                         End Select
                     Next
                 End With

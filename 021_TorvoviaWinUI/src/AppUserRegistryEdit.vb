@@ -178,6 +178,7 @@ Partial Public Class AppUserRegistryEdit
         'This call is required by the Windows Form Designer.
         InitializeComponent()
         If businessObject Is Nothing Then Throw New ArgumentNullException("businessObject", "businessObject is null.")
+        Me.DataObject = businessObject
         NewCommon(businessObject.SysArgs, listSource)
     End Sub
 
@@ -470,6 +471,8 @@ Partial Public Class AppUserRegistryEdit
         ' already reported the error.
         If Not OpenRecord(id) Then
             Me.Close()
+            Me.objObjectEvents = Nothing
+            Application.Forms.Remove(Me)
             Me.Dispose()
             Return
         End If
@@ -594,6 +597,7 @@ Partial Public Class AppUserRegistryEdit
                                 Dim frmEdit As New AppUserRegistryEdit(mSysArgs)
                                 frmEdit.OpenForm(CInt(Me.Id))
                                 frmEdit.Text = "Re-opened: " & frmEdit.Text
+                                Return False
                             Case Else
                                 Return False
                         End Select

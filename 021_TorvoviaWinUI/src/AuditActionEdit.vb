@@ -113,6 +113,7 @@ Partial Public Class AuditActionEdit
         If businessObj Is Nothing Then
             Throw New ArgumentNullException("businessObject", "businessObject is null.")
         End If
+        DataObject = businessObj
         NewCommon(businessObj.SysArgs, listSource)
     End Sub
 
@@ -348,14 +349,15 @@ Partial Public Class AuditActionEdit
                         mSysArgs.ShowErr(Me, res)
                         Return False
                     Case IMethodResult.MethodResultStatus.ConcurrencyProblem
-                        ' After OK, a second form opens on the same Id and this method carries on
-                        ' through the success steps below, so the caller gets True.
+                        ' After OK, a second form opens on the same Id and this method returns
+                        ' False, so the caller gets False.
                         Select Case MessageBoxShow(res.ErrorMessage + ControlChars.NewLine + "Re-open this record now?", Text, MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
                             Case DialogResult.OK
                                 Dim frm As New AuditActionEdit(mSysArgs)
                                 frm.OpenForm(Id)
                                 frm.Text = "Re-opened: " + frm.Text
                                 frm = Nothing
+                                Return False
                             Case Else
                                 Return False
                         End Select

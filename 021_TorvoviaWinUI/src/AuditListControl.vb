@@ -106,9 +106,9 @@ Public Class AuditListControl
             End If
 
             With _auditAction
-                If Not ((.ID Is Nothing) And (Not IsDBNull(Me.AuditActionId.Value))) AndAlso CInt(.ID) = Me.AuditActionId.Value Then
+                If (.ID IsNot Nothing) AndAlso (Me.AuditActionId IsNot Nothing) AndAlso CInt(.ID) = Me.AuditActionId.Value Then
                     ' Nothing to do
-                ElseIf Me.AuditActionId = 0 Then
+                ElseIf Me.AuditActionId.GetValueOrDefault() = 0 Then
                     .AddNew()
                 Else
                     Dim result = .OpenRecord(Me.AuditActionId)
@@ -171,9 +171,9 @@ Public Class AuditListControl
             End If
 
             With _appUser
-                If Not ((.ID Is Nothing) And (Not IsDBNull(Me.AppUserId.Value))) AndAlso CInt(.ID) = Me.AppUserId.Value Then
+                If (.ID IsNot Nothing) AndAlso (Me.AppUserId IsNot Nothing) AndAlso CInt(.ID) = Me.AppUserId.Value Then
                     ' Nothing to do
-                ElseIf Me.AppUserId = 0 Then
+                ElseIf Me.AppUserId.GetValueOrDefault() = 0 Then
                     .AddNew()
                 Else
                     Dim result = .OpenRecord(Me.AppUserId)
@@ -620,9 +620,8 @@ Public Class AuditListControl
                             ' is skipped.
                             With .Columns("Event Date")
                                 .DisplayFormat.FormatType = DevExpress.Utils.FormatType.Custom
-                                ' hh is the 12-hour clock and the format has no AM/PM marker, so
-                                ' 14:05:09 shows as 02:05:09.
-                                .DisplayFormat.FormatString = "ddd dd MMM yy hh:mm:ss"
+                                ' HH is the 24-hour clock, so 14:05:09 shows as 14:05:09.
+                                .DisplayFormat.FormatString = "ddd dd MMM yy HH:mm:ss"
                                 .GroupInterval = DevExpress.XtraGrid.ColumnGroupInterval.DateRange
                             End With
 

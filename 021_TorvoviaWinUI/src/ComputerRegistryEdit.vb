@@ -166,11 +166,11 @@ Public Class ComputerRegistryEdit
         Me.InitializeComponent()
 
         ' This check runs after InitializeComponent, so the designer controls already exist when
-        ' the exception is thrown. Only the object's SysArgs is used here.
+        ' the exception is thrown. NewCommon hands the object to the edit control.
         If businessObject Is Nothing Then Throw New ArgumentNullException("businessObject", "businessObject is null.")
 
         ' Add any initialization after the InitializeComponent() call.
-        NewCommon(businessObject.SysArgs, listSource)
+        NewCommon(businessObject.SysArgs, listSource, businessObject)
     End Sub
 
     ''' <summary>
@@ -179,7 +179,7 @@ Public Class ComputerRegistryEdit
     ''' <param name="sysArgs">All the system values</param>
     ''' <param name="listSource">list control that has requested this edit (optional)</param>
     ''' <remarks></remarks>
-    Private Sub NewCommon(ByVal sysArgs As ISystemArguments, ByVal listSource As IFormListHelper)
+    Private Sub NewCommon(ByVal sysArgs As ISystemArguments, ByVal listSource As IFormListHelper, Optional ByVal businessObject As ComputerRegistry = Nothing)
         If sysArgs Is Nothing Then Throw New ArgumentNullException("sysArgs", "sysArgs is null.")
 
         mSysArgs = sysArgs
@@ -187,7 +187,7 @@ Public Class ComputerRegistryEdit
         ' Assigning the WithEvents field is what connects the DirtyHasChanged handler. This must
         ' happen before Init so events raised during initialisation are handled.
         EditRecordControl = ComputerRegistryLayoutEditControl1
-        EditRecordControl.Init(New ComputerRegistry(sysArgs))
+        EditRecordControl.Init(If(businessObject, New ComputerRegistry(sysArgs)))
 
         objObjectEvents = sysArgs.ObjectEvents
 
@@ -223,6 +223,7 @@ Public Class ComputerRegistryEdit
             If EditRecordControl.OpenRecord(id).Result <> IMethodResult.MethodResultStatus.Good Then
                 ' If the record cannot be opened, the form is closed and disposed without being
                 ' shown, so callers must not use it after this returns.
+                Application.Forms.Remove(Me)
                 Me.Close()
                 Me.Dispose()
                 Return

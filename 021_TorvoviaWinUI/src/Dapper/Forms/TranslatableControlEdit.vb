@@ -56,6 +56,7 @@ Public Class TranslatableControlEdit
             Throw New ArgumentNullException("businessObject", "businessObject is null.")
         End If
 
+        Me.BusinessObject = businessObject
         NewCommon(businessObject.SysArgs, listSource)
     End Sub
 

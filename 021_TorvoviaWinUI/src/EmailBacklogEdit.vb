@@ -119,8 +119,9 @@ Public Class EmailBacklogEdit : Inherits BaseForms.BaseEditForm
     Public Sub New(ByVal businessObject As EmailBacklog, ByVal listSource As IFormListHelper)
         MyBase.New()
         Me.InitializeComponent()
-        ' Only the SysArgs of businessObject is taken. NewCommon supplies the data object.
+        ' businessObject becomes the data object, and NewCommon takes its SysArgs.
         If businessObject Is Nothing Then Throw New ArgumentNullException("businessObject", "businessObject is null.")
+        Me.DataObject = businessObject
         Me.NewCommon(businessObject.SysArgs, listSource)
     End Sub
 

@@ -126,10 +126,10 @@ Public Class ErrorLogListControl
             End If
 
             With _appUser
-                If Not (.ID Is Nothing And Not IsDBNull(AppUserId.Value)) Then
+                If Not (.ID Is Nothing OrElse AppUserId Is Nothing) Then
                     If CInt(.ID) = AppUserId.Value Then Return _appUser
                 End If
-                If AppUserId = 0 Then
+                If AppUserId Is Nothing Then
                     .AddNew()
                 Else
                     Dim result As IMethodResult = .OpenRecord(AppUserId)

@@ -601,8 +601,10 @@ Partial Public Class InstallRequirementListControl
         ' One business object is reused to evaluate every row. The grid source must be a DataView.
         Dim updateInstallRequirement = New InstallRequirement(mSysArgs)
         For Each updateRow As DataRow In CType(GridView.DataSource, DataView).Table.Rows
+            Dim wasUnchanged As Boolean = updateRow.RowState = DataRowState.Unchanged
             updateInstallRequirement.OpenRecordByDataRow(updateRow)
             updateRow.Item("Status") = updateInstallRequirement.EvaluateRequirement
+            If wasUnchanged Then updateRow.AcceptChanges()
         Next
     End Sub
 

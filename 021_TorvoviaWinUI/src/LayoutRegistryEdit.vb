@@ -140,6 +140,7 @@ Public Class LayoutRegistryEdit
         ' The check runs after InitializeComponent, so a Nothing argument still leaves built but
         ' unregistered controls.
         If businessObject Is Nothing Then Throw New ArgumentNullException("businessObject", "businessObject is null.")
+        DataObject = businessObject
         '  initialise common
         NewCommon(businessObject.SysArgs, listSource)
     End Sub
@@ -812,6 +813,7 @@ Public Function UIHasErrors() As Interfaces.IMethodResult
     End Sub
 
     Private Sub BtnCopyLayoutXML_Click(sender As Object, e As EventArgs) Handles BtnCopyLayoutXML.Click
+        If String.IsNullOrEmpty(LayoutXML) Then Exit Sub
         My.Computer.Clipboard.SetText(LayoutXML)
     End Sub
 

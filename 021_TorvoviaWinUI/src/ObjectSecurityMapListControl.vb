@@ -698,8 +698,8 @@ Public Class ObjectSecurityMapListControl : Inherits BaseListControl
                 .OpenForm()
                 ' Without a remembered size the list is centred on this control.
                 If Not .RememberSizeKeyHasValues Then
-                    .Left = Me.Left + (Me.Width - .Width) / 2
-                    .Top = Me.Top + (Me.Height - .Height) / 2
+                    .Left = Me.PointToScreen(System.Drawing.Point.Empty).X + (Me.Width - .Width) / 2
+                    .Top = Me.PointToScreen(System.Drawing.Point.Empty).Y + (Me.Height - .Height) / 2
                 End If
 
                 With .ObjectSecurityListControl1

@@ -336,6 +336,7 @@ Partial Public Class BaseDapperListControl
                 Me.barButtonItemReactivateDeleted.Visibility = BarItemVisibility.Never
                 Me.barCheckItemHideDeleted.Visibility = BarItemVisibility.Never
             End If
+            GridRowStyleVariablesInit()
         End Set
         Get
             Return _UsesDeletedDate

@@ -1875,7 +1875,7 @@ Public Class FormSecurityView
             End With
 
             'Create xml file
-            Dim xmlWriter As Xml.XmlTextWriter = New Xml.XmlTextWriter(New System.IO.FileStream(szFileName, IO.FileMode.Create), System.Text.Encoding.ASCII)
+            Dim xmlWriter As Xml.XmlTextWriter = New Xml.XmlTextWriter(New System.IO.FileStream(szFileName, IO.FileMode.Create), System.Text.Encoding.UTF8)
             Using xmlWriter
                 xmlWriter.Formatting = Xml.Formatting.Indented
                 myDataSet.WriteXml(xmlWriter)

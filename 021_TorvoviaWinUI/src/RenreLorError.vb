@@ -77,7 +77,7 @@ Public Class RenreLorError
         Else
             f.ShowDialog(ex, errStyle, Nothing)
         End If
-        f = Nothing
+        f.Dispose()
 
     End Sub
 

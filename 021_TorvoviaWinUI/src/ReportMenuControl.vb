@@ -281,7 +281,8 @@ Public Class ReportMenuControl
                 ' DirectCast throws if the stored bytes decode to an image that is not a Bitmap.
                 ' GetReportCriteriaNodeImageIndex catches that and reports the error.
                 Dim img = DirectCast(System.Drawing.Image.FromStream(ms), Bitmap)
-                Dim ico As Icon = Icon.FromHandle(img.GetHicon)
+                Dim ico As Icon = ObjectImageManager.IconFromBitmap(img)
+                img.Dispose()
                 AddReportImageToCache(oCacheItem, ico)
             End Using
         Else
@@ -291,7 +292,8 @@ Public Class ReportMenuControl
         If Not IsDBNull(row("ReportIconForSavedCriteria")) Then
             Using ms As New MemoryStream(CType(row("ReportIconForSavedCriteria"), Byte()))
                 Dim img = DirectCast(System.Drawing.Image.FromStream(ms), Bitmap)
-                Dim ico As Icon = Icon.FromHandle(img.GetHicon)
+                Dim ico As Icon = ObjectImageManager.IconFromBitmap(img)
+                img.Dispose()
                 AddReportSavedCriteriaImageToCache(oCacheItem, ico)
             End Using
         Else

@@ -743,11 +743,11 @@ Public Class BaseEditForm
 
     Private Sub BaseEditForm_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Dim blCancel As Boolean
-        If e.KeyCode = Keys.N AndAlso e.Modifiers = Keys.Alt Then
+        If e.KeyCode = Keys.N AndAlso e.Modifiers = Keys.Alt AndAlso Not _readOnly Then
             e.Handled = True
             RaiseEvent AddButtonClicked(blCancel)
 
-        ElseIf e.KeyCode = Keys.S AndAlso e.Modifiers = Keys.Alt Then
+        ElseIf e.KeyCode = Keys.S AndAlso e.Modifiers = Keys.Alt AndAlso Not _readOnly Then
             e.Handled = True
             ' Same guard as the Save button, so row changes during the save are ignored.
             mSavingRecord = True

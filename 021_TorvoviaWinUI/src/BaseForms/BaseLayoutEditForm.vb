@@ -510,10 +510,9 @@ Public Partial Class BaseLayoutEditForm : Inherits BaseForm
   Private Sub BaseEditForm_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
     Dim Cancel As Boolean
     ' Modifiers must equal Alt exactly, so Ctrl+Alt+N does not trigger this.
-    If e.KeyCode = Keys.N AndAlso e.Modifiers = Keys.Alt Then
+    If e.KeyCode = Keys.N AndAlso e.Modifiers = Keys.Alt AndAlso Not _readOnly Then
       'Add Keyboard shortcut
       e.Handled = True
-      ' The add shortcut raises its event even when read-only mode has hidden the button.
       RaiseEvent AddButtonClicked(Cancel)
     ElseIf e.KeyCode = Keys.S AndAlso e.Modifiers = Keys.Alt AndAlso Not _readOnly Then
       'Save Keyboard shortcut

@@ -61,9 +61,9 @@ Public Class AppRegistryEdit
 
     Private Sub AppRegistryEdit_DoSaveRecord(ByRef cancel As Boolean) Handles Me.DoSaveRecord
         Try
-            ' If SaveRecord throws, cancel keeps whatever value it had on entry.
             cancel = Not SaveRecord()
         Catch ex As Exception
+            cancel = True
             mSysArgs.ShowErr(System.Reflection.MethodBase.GetCurrentMethod().Name, ex)
         End Try
     End Sub
@@ -324,6 +324,7 @@ Public Class AppRegistryEdit
         ' being shown.
         If OpenRecord(id) = False Then
             Me.Close()
+            AppRegistryEdit_FormClosed(Me, New FormClosedEventArgs(CloseReason.None))
             Me.Dispose()
             Exit Sub
         End If
@@ -423,8 +424,7 @@ Public Class AppRegistryEdit
                         mSysArgs.ShowErr(Me, mr)
                         Return False
                     Case IMethodResult.MethodResultStatus.Deleted
-                        ' On OK this case falls through to the same bookkeeping as a successful
-                        ' save and returns True.
+                        ' On OK the record is re-opened in a new form and this save returns False.
                         Dim vbResult As DialogResult = MessageBoxShow(mr.ErrorMessage & vbCrLf & "Re-open this record now?", Text, MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
                         If vbResult = DialogResult.OK Then
                             Dim fm As New Torvovia.WinUI.AppRegistryEdit(mSysArgs)
@@ -435,6 +435,7 @@ Public Class AppRegistryEdit
                             ' This only drops the local reference. The new form stays reachable
                             ' through Application.Forms.
                             fm = Nothing
+                            Return False
                         Else
                             Return False
                         End If

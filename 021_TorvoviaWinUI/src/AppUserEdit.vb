@@ -48,6 +48,7 @@ Public Class AppUserEdit
         Try
             cancel = Not SaveRecord()
         Catch ex As Exception
+            cancel = True
             mSysArgs.ShowErr(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
         End Try
     End Sub
@@ -535,8 +536,6 @@ Public Class AppUserEdit
                     methodResult = .SaveRecord
                     Select Case methodResult.Result
                         Case Interfaces.IMethodResult.MethodResultStatus.PassedCompleted
-                        ' On OK, a second editor opens on the same Id and this form carries on as
-                        ' after a save. Cancel returns False and leaves the edits in place.
                         Case Interfaces.IMethodResult.MethodResultStatus.FailedReExecute
                             Dim rVal As DialogResult
                             rVal = MessageBoxShow(methodResult.ErrorMessage & ControlChars.NewLine & "Re-open this record now?", Me.Text, MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
@@ -544,6 +543,7 @@ Public Class AppUserEdit
                                 Dim editForm As New AppUserEdit(mSysArgs)
                                 editForm.OpenForm(CInt(Me.Id))
                                 editForm.Text = "Re-opened: " & editForm.Text
+                                Return False
                             Else
                                 Return False
                             End If

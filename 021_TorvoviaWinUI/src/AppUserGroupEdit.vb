@@ -42,6 +42,7 @@ Public Class AppUserGroupEdit
         Try
             cancel = Not SaveRecord()
         Catch ex As Exception
+            cancel = True
             mSysArgs.ShowErr(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
         End Try
     End Sub

@@ -37,6 +37,7 @@ Public Class AppUserGroupToObjectSecurityGroupEdit
         Try
             cancel = Not SaveRecord()
         Catch ex As Exception
+           cancel = True
            mSysArgs.ShowErr(System.Reflection.MethodInfo.GetCurrentMethod().Name, ex)
         End Try
     End Sub
@@ -285,6 +286,7 @@ Public Class AppUserGroupToObjectSecurityGroupEdit
         ' refresh before Show so the first paint is current.
         If OpenRecord(id) = False Then
             Me.Close()
+            AppUserGroupToObjectSecurityGroupEdit_FormClosed(Me, New FormClosedEventArgs(CloseReason.None))
             Me.Dispose()
             Exit Sub
         End If

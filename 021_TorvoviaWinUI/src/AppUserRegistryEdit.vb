@@ -94,6 +94,7 @@ Partial Public Class AppUserRegistryEdit
             'all fields and validation should have been checked already in SaveRecord
             cancel = Not SaveRecord()
         Catch ex As Exception
+            cancel = True
             Me.mSysArgs.ShowErr(MethodBase.GetCurrentMethod.Name, ex)
         End Try
     End Sub

@@ -39,9 +39,9 @@ Partial Public Class AuditActionEdit
 
     Private Sub AuditActionEdit_DoSaveRecord(ByRef cancel As Boolean) Handles Me.DoSaveRecord
         Try
-            ' If SaveRecord throws, cancel keeps the value it came in with.
             cancel = Not SaveRecord()
         Catch ex As System.Exception
+            cancel = True
             mSysArgs.ShowErr(System.Reflection.MethodBase.GetCurrentMethod().Name, ex)
         End Try
     End Sub
@@ -255,6 +255,7 @@ Partial Public Class AuditActionEdit
         ' shown.
         If Not OpenRecord(recordId) Then
             Close()
+            AuditActionEdit_FormClosed(Me, New FormClosedEventArgs(CloseReason.None))
             Dispose()
             Exit Sub
         End If

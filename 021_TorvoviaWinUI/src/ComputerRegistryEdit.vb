@@ -83,7 +83,7 @@ Public Class ComputerRegistryEdit
 
 #End Region
 
-    Private Sub ComputerRegistryEdit_IdChanged(ByVal value As Object) Handles Me.IdChanged
+    Private Sub ComputerRegistryEdit_IdChanged(ByVal value As Object) Handles ComputerRegistryLayoutEditControl1.IdChanged
         Try
             ' Keeps the base tabs in step with the record now loaded.
             BaseTabsRefresh()

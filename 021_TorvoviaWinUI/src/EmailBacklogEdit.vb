@@ -46,10 +46,10 @@ Public Class EmailBacklogEdit : Inherits BaseForms.BaseEditForm
 
     Private Sub EmailBacklogEdit_DoSaveRecord(ByRef cancel As Boolean) Handles Me.DoSaveRecord
         Try
-            ' Cancel is set only when SaveRecord returns False. An exception is shown and leaves
-            ' cancel unchanged.
+            ' Cancel is set when SaveRecord returns False or throws.
             cancel = Not Me.SaveRecord()
         Catch ex As Exception
+            cancel = True
             Me.mSysArgs.ShowErr(System.Reflection.MethodInfo.GetCurrentMethod.Name, ex)
         End Try
     End Sub
@@ -322,6 +322,7 @@ Public Class EmailBacklogEdit : Inherits BaseForms.BaseEditForm
         ' without being displayed.
         If Not Me.OpenRecord(id) Then
             Me.Close()
+            EmailBacklogEdit_FormClosed(Me, New FormClosedEventArgs(CloseReason.None))
             Exit Sub
         End If
         Me.BaseTabsRefresh()

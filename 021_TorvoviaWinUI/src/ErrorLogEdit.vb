@@ -52,6 +52,7 @@ Partial Public Class ErrorLogEdit
 		Try
 			cancel = Me.SaveRecord() = False
 		Catch ex As Exception
+			cancel = True
 			Me.mSysArgs.ShowErr(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
 		End Try
 

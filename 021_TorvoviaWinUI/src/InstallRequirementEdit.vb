@@ -52,6 +52,7 @@ Public Class InstallRequirementEdit
         Try
             cancel = Not SaveRecord()
         Catch ex As Exception
+            cancel = True
             mSysArgs.ShowErr(System.Reflection.MethodBase.GetCurrentMethod().Name, ex)
         End Try
     End Sub
@@ -394,6 +395,7 @@ Public Class InstallRequirementEdit
         ' if load fails then close the form 
         If Not OpenRecord(id) Then
             Me.Close()
+            InstallRequirementEdit_FormClosed(Me, New FormClosedEventArgs(CloseReason.None))
             Me.Dispose()
             Exit Sub
         End If
@@ -530,8 +532,7 @@ Public Class InstallRequirementEdit
                         mSysArgs.ShowErr(Me, mrSave)
                         Return False
                     ' The user chooses between a second form reopened on this Id and staying on
-                    ' the current edits. On OK the method carries on and returns True, so a form
-                    ' with SaveClosesForm set will close after the new one is shown.
+                    ' the current edits. Either way this save returns False.
                     Case IMethodResult.MethodResultStatus.Reload
                         ' Save returned an informational message that allows 
                         ' Ask the user if they want to re-open the edit form on this record
@@ -548,6 +549,7 @@ Public Class InstallRequirementEdit
                             ' This drops only the local reference; the new form stays listed in
                             ' Application.Forms from NewCommon until it is closed.
                             f = Nothing
+                            Return False
                         Else
                             ' Do not close the edit screen 
                             Return False

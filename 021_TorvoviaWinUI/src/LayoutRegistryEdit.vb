@@ -59,6 +59,7 @@ Public Class LayoutRegistryEdit
             cancel = (SaveRecord() = False)
 
         Catch ex As Exception
+            cancel = True
             mSysArgs.ShowErr(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
         End Try
 
@@ -433,7 +434,7 @@ Public Function OpenFormDialog(ByVal id As Integer, ByVal defaultValues As List(
         '  general purpose method for opening a business object as a new window (ie not modal, but you will need to dispose the form yourself after closing)
         Me.DefaultValues = defaultValues
         ' On failure the form disposes itself, so the caller must not use it afterwards.
-        If Me.OpenRecord(id) = False Then Me.Close() : Me.Dispose() : Exit Sub
+        If Me.OpenRecord(id) = False Then Me.Close() : LayoutRegistryEdit_FormClosed(Me, New FormClosedEventArgs(CloseReason.None)) : Me.Dispose() : Exit Sub
         BaseTabsRefresh()
         Me.Show()
     End Sub

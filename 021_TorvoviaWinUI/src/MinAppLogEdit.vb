@@ -60,7 +60,7 @@ Public Class MinAppLogEdit
         End Try
     End Sub
 
-    Private Sub AppLogEdit_IdChanged(value As Object) Handles Me.IdChanged
+    Private Sub AppLogEdit_IdChanged(value As Object) Handles AppLogLayoutEditControl1.IdChanged
         Try
             BaseTabsRefresh()
         Catch ex As Exception
@@ -189,6 +189,7 @@ Public Class MinAppLogEdit
             ' not use the instance after OpenForm returns in that case.
             If Not returnvalue.Result = IMethodResult.MethodResultStatus.Successful Then
                 Me.Close()
+                AppLogEdit_FormClosed(Me, New FormClosedEventArgs(CloseReason.None))
                 Me.Dispose()
                 Return
             End If

@@ -64,6 +64,7 @@ Partial Public Class MinTranslationTextEdit
         Try
             cancel = Not SaveRecord()
         Catch ex As Exception
+            cancel = True
             mSysArgs.ShowErr(System.Reflection.MethodBase.GetCurrentMethod().Name, ex)
         End Try
     End Sub
@@ -368,6 +369,7 @@ Partial Public Class MinTranslationTextEdit
         ' A record that cannot be opened closes the form before it is ever shown.
         If Not OpenRecord(id) Then
             Me.Close()
+            TranslationTextEdit_FormClosed(Me, New FormClosedEventArgs(CloseReason.None))
             Exit Sub
         End If
         BaseTabsRefresh()
@@ -464,14 +466,14 @@ Partial Public Class MinTranslationTextEdit
                     Case IMethodResult.MethodResultStatus.Concurrency
                         Dim dlgRes As DialogResult
                         dlgRes = MessageBoxShow(result.ErrorMessage & ControlChars.CrLf & "Re-open this record now?", Me.Text, MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
-                        ' Choosing OK opens the record in a second form. This form then continues
-                        ' into the success steps below, while Cancel returns False.
+                        ' Choosing OK opens the record in a second form. Either choice returns False.
                         If dlgRes = Windows.Forms.DialogResult.OK Then
                             Dim frmCount As New MinTranslationTextEdit(mSysArgs)
                             frmCount.OpenForm(CType(Me.Id, Integer))
 
                             frmCount.Text = "Re-opened: " & frmCount.Text
                             frmCount = Nothing
+                            Return False
                         Else
                             Return False
                         End If

@@ -74,6 +74,7 @@ Public Class ModuleLicenseEdit
         Try
             cancel = Not SaveRecord()
         Catch ex As Exception
+            cancel = True
             mSysArgs.ShowErr(MethodBase.GetCurrentMethod.Name, ex)
         End Try
     End Sub
@@ -480,8 +481,8 @@ Public Class ModuleLicenseEdit
                         Return False
 
                     Case IMethodResult.MethodResultStatus.DBConCurrencyError
-                        ' Only Cancel returns False here. OK opens the stored record in a second
-                        ' form, and execution continues past the Select.
+                        ' Both choices return False here. OK also opens the stored record in a
+                        ' second form.
                         If MessageBoxShow(methodResult.ErrorMessage & vbNewLine &
                             "Re-open this record now?", Text, MessageBoxButtons.OKCancel,
                             Windows.Forms.MessageBoxIcon.Question) = Windows.Forms.DialogResult.OK Then
@@ -489,6 +490,7 @@ Public Class ModuleLicenseEdit
                             frm.OpenForm(CInt(Me.Id))
                             frm.Text = "Re-opened: " & frm.Text
                             frm = Nothing
+                            Return False
                         Else
                             Return False
                         End If

@@ -69,6 +69,7 @@ Public Class ObjectSecurityGroupEdit
             cancel = (SaveRecord() = False)
 
         Catch ex As Exception
+            cancel = True
             mSysArgs.ShowErr(Reflection.MethodInfo.GetCurrentMethod.Name, ex)
         End Try
     End Sub
@@ -420,6 +421,7 @@ Public Class ObjectSecurityGroupEdit
         ' When the record cannot be opened, the form is closed and disposed and is never shown.
         If OpenRecord(id) = False Then
             Me.Close()
+            ObjectSecurityGroupEdit_FormClosed(Me, New FormClosedEventArgs(CloseReason.None))
             Me.Dispose()
             Exit Sub
         End If
@@ -547,14 +549,13 @@ Public Class ObjectSecurityGroupEdit
                         mSysArgs.ShowErr(Me, mr)
                         Return False
 
-                    ' On OK a second form opens the record by the current Id, and this method
-                    ' carries on as if the save succeeded. On Cancel it returns False, so the save
-                    ' button does not close this form.
+                    ' On OK a second form opens the record by the current Id. Either way this
+                    ' method returns False, so the save button does not close this form.
                     Case IMethodResult.MethodResultStatus.RecordChanged
                         ' Record was changed by somone else, should we reloaded it? (or cancel to return to a list)
                         Dim result As DialogResult = MessageBoxShow(mr.ErrorMessage & vbNewLine & "Re-open this record now?", Me.Text, MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
                         If result = Windows.Forms.DialogResult.OK Then
-                            ' Open a new form for the updated record, but allow this form to be closed.
+                            ' Open a new form for the updated record.
                             Dim objProduct As New ObjectSecurityGroupEdit(mSysArgs)
                             ' OpenForm sets SaveClosesForm to False and shows the form. If the
                             ' record cannot be opened, the new form closes and disposes itself.
@@ -563,6 +564,7 @@ Public Class ObjectSecurityGroupEdit
                             ' Dropping the local reference does not end the new form, because its
                             ' constructor added it to Application.Forms.
                             objProduct = Nothing
+                            Return False
                         Else
                             'Cancel so return to list.
                             Return False

@@ -75,6 +75,7 @@ Public Class ObjectSecurityMapEdit
     Try
       cancel = Not Me.SaveRecord()
     Catch ex As Exception
+      cancel = True
       mSysArgs.ShowErr(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
     End Try
   End Sub
@@ -485,6 +486,7 @@ Public Class ObjectSecurityMapEdit
     Me.DefaultValues = defaultValues
     If Me.OpenRecord(id) = False Then
       Me.Close()
+      ObjectSecurityMapEdit_FormClosed(Me, New FormClosedEventArgs(CloseReason.None))
       Me.Dispose()
       Exit Sub
     End If
@@ -611,6 +613,7 @@ Public Class ObjectSecurityMapEdit
               Dim frmAsk As New ObjectSecurityMapEdit(mSysArgs)
               frmAsk.OpenForm(CInt(Me.Id))
               frmAsk.Text = "Re-opened: " & frmAsk.Text
+              Return False
             Else
               Return False
             End If

@@ -155,6 +155,7 @@ Public Class OutputSubscriptionEdit
         Try
             cancel = Not Me.SaveRecord()
         Catch ex As System.Exception
+            cancel = True
             mSysArgs.ShowErr(Reflection.MethodInfo.GetCurrentMethod.Name, ex)
         End Try
     End Sub
@@ -819,6 +820,7 @@ Public Class OutputSubscriptionEdit
         ' On failure the form is closed and disposed, so the caller must not use it again.
         If Not Me.OpenRecord(id) Then
             Me.Close()
+            OutputSubscriptionEdit_FormClosed(Me, New FormClosedEventArgs(CloseReason.None))
             Me.Dispose()
         Else
             Me.BaseTabsRefresh()
@@ -965,7 +967,7 @@ Public Class OutputSubscriptionEdit
                         Me.mSysArgs.ShowErr(Me, methodResult)
                         Return False
                     ' On DuplicateKey with OK, a second form is opened on the same Id. This method
-                    ' then carries on through the code below, as on Success.
+                    ' then returns False, as on Cancel.
                     Case IMethodResult.MethodResultStatus.DuplicateKey
                         Dim reopen As Windows.Forms.DialogResult
 
@@ -983,6 +985,7 @@ Public Class OutputSubscriptionEdit
                             frm.OpenForm(CInt(Me.Id))
                             frm.Text = "Re-opened: " & frm.Text
                             frm = Nothing
+                            Return False
 
                         Else
                             Return False

@@ -169,6 +169,7 @@ Public Class PivotReportingTemplateEdit
         Try
             cancel = Not SaveRecord()
         Catch ex As Exception
+            cancel = True
             mSysArgs.ShowErr(System.Reflection.MethodBase.GetCurrentMethod().Name, ex)
         End Try
     End Sub

@@ -56,6 +56,7 @@ Partial Public Class PurgeTableEdit
         Try
             cancel = Not Me.SaveRecord()
         Catch ex As Exception
+            cancel = True
             mSysArgs.ShowErr(System.Reflection.MethodBase.GetCurrentMethod.Name, ex)
         End Try
     End Sub
@@ -350,6 +351,7 @@ Partial Public Class PurgeTableEdit
         ' use this instance afterwards.
         If Not OpenRecord(id) Then
             Me.Close()
+            PurgeTableEdit_FormClosed(Me, New FormClosedEventArgs(CloseReason.None))
             Me.Dispose()
             Exit Sub 'Bail out if open failed this will also bail if there were security issues
         End If

@@ -406,9 +406,8 @@ Partial Public Class ReportCriteriaControlEdit
 					mSysArgs.ShowErr(Me, result)
 					Return False
 
-				' On OK a second form opens on the same Id with the stored version, and execution
-				' then continues below as it would after a success. Cancel leaves this form's
-				' edits unsaved.
+				' On OK a second form opens on the same Id with the stored version. Either way
+				' this save returns False and this form's edits stay unsaved.
 				Case IMethodResult.MethodResultStatus.ConcurrencyError
 
 					Dim confirm As System.Windows.Forms.DialogResult = MessageBoxShow(result.ErrorMessage & ControlChars.NewLine & "Re-open this record now?", Me.Text, MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
@@ -419,6 +418,7 @@ Partial Public Class ReportCriteriaControlEdit
                         ' Dropping this reference does not end the second form: OpenForm shows it
                         ' and its constructor registers it in Application.Forms.
                         newForm = Nothing
+                        Return False
                     Else
                         Return False
                     End If

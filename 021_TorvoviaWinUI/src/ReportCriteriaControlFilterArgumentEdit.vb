@@ -502,14 +502,14 @@ Public Class ReportCriteriaControlFilterArgumentEdit
                         mSysArgs.ShowErr(Me, mrSaveRecord)
                         Return False
                     Case IMethodResult.MethodResultStatus.ssmrsHasBeenDeleted
-                        ' If the user answers OK, a second edit form opens on the same Id. This
-                        ' case does not return, so execution continues into the common save below
-                        ' and the method returns True.
+                        ' If the user answers OK, a second edit form opens on the same Id. Either
+                        ' answer returns False.
                         Dim result As DialogResult = MessageBoxShow(mrSaveRecord.ErrorMessage + vbNewLine + "Re-open this record now?", Text, System.Windows.Forms.MessageBoxButtons.OKCancel, System.Windows.Forms.MessageBoxIcon.Question)
                         If result = Windows.Forms.DialogResult.OK Then
                             Dim newEditForm As New ReportCriteriaControlFilterArgumentEdit(mSysArgs)
                             newEditForm.OpenForm(Id)
                             newEditForm.Text = "Re-opened: " & newEditForm.Text
+                            Return False
                         Else
                             Return False
                         End If
@@ -816,6 +816,7 @@ Public Class ReportCriteriaControlFilterArgumentEdit
         Try
             cancel = Not SaveRecord()
         Catch ex As Exception
+            cancel = True
             mSysArgs.ShowErr(System.Reflection.MethodBase.GetCurrentMethod().Name, ex)
         End Try
     End Sub

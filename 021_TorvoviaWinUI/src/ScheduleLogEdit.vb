@@ -669,9 +669,8 @@ Public Class ScheduleLogEdit
                     mSysArgs.ShowErr(Me, objResult)
                     Return False
 
-                ' On OK a second form opens the record under the current Id, and this method
-                ' carries on with the success steps below and returns True. On Cancel it returns
-                ' False and the form keeps its edits.
+                ' On OK a second form opens the record under the current Id. Either way this
+                ' method returns False and the form keeps its edits.
                 Case IMethodResult.MethodResultStatus.FailureCanBeRetried
 
                     Dim reopenDialog As DialogResult
@@ -685,6 +684,7 @@ Public Class ScheduleLogEdit
                         objNewForm.OpenForm(CInt(Me.Id))
                         objNewForm.Text = "Re-opened: " & objNewForm.Text
                         objNewForm = Nothing
+                        Return False
                     Else
                         Return False
                     End If

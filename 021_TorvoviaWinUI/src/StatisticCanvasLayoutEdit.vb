@@ -360,12 +360,12 @@ Public Class StatisticCanvasLayoutEdit
                     Case IMethodResult.MethodResultStatus.ReopenThisRecord
                         Dim dlgResult As System.Windows.Forms.DialogResult = MessageBoxShow(String.Format("{0}{1}Re-open this record now?", methResult.ErrorMessage, vbCrLf), Text, Windows.Forms.MessageBoxButtons.OKCancel, Windows.Forms.MessageBoxIcon.Question)
                         If dlgResult = DialogResult.OK Then
-                            ' The record opens in a second form. On OK this form still goes on to
-                            ' store the new key and timestamp below.
+                            ' The record opens in a second form, and this save returns False.
                             With New StatisticCanvasLayoutEdit(mSysArgs)
                                 .OpenForm(CInt(Id))
                                 .Text = "Re-opened: " & .Text
                             End With
+                            Return False
                         Else
                             Return False
                         End If

@@ -475,14 +475,15 @@ Partial Public Class StatisticCanvasLayoutToPanelEdit
                         mSysArgs.ShowErr(Me, iResult)
                         Return False
                     Case Interfaces.IMethodResult.MethodResultStatus.ReOpenRequired
-                        ' On OK a second form is opened on the current Id, and this form then goes
-                        ' on through the steps after the Select as it would for Passed.
+                        ' On OK a second form is opened on the current Id. Either way this save
+                        ' returns False.
                         Dim oDialogResult As Windows.Forms.DialogResult = MessageBoxShow(iResult.ErrorMessage & vbNewLine & "Re-open this record now?", Me.Text, MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
                         If oDialogResult = DialogResult.OK Then
                             With New StatisticCanvasLayoutToPanelEdit(mSysArgs)
                                 .OpenForm(CInt(Id))
                                 .Text = "Re-opened: " & .Text
                             End With
+                            Return False
                         Else
                             Return False
                         End If

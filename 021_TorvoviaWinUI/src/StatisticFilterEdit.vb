@@ -827,13 +827,13 @@ Public Class StatisticFilterEdit
                     Case IMethodResult.MethodResultStatus.ksRecordAlreadyExists
                         sMsg = String.Format("{0}{1}Re-open this record now?", m.ErrorMessage, vbCrLf)
                         mr = MessageBoxShow(sMsg, Me.Text, MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
-                        ' After a new window is opened on this Id, the code goes on to the steps
-                        ' below as if the save had succeeded.
+                        ' After a new window is opened on this Id, the save returns False.
                         If mr = DialogResult.OK Then
                             Dim newBaseEditForm As New StatisticFilterEdit(mSysArgs)
                             Call newBaseEditForm.OpenForm(Me.Id)
                             newBaseEditForm.Text = "Re-opened: " & newBaseEditForm.Text
                             newBaseEditForm = Nothing
+                            Return False
                         Else
                             Return False
                         End If

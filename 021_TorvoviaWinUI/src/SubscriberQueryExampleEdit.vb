@@ -440,10 +440,8 @@ Public Class SubscriberQueryExampleEdit
                     Case IMethodResult.MethodResultStatus.Error
                         mSysArgs.ShowErr(Me, methodResult)
                         Return False
-                    ' On OK a second form opens on the same Id, and this method then carries on as
-                    ' if the save succeeded: Id, OldId, the stamp and the record state are all
-                    ' taken from the business object. Cancel returns False and leaves the form
-                    ' unchanged.
+                    ' On OK a second form opens on the same Id. OK and Cancel both return False
+                    ' and leave the form unchanged.
                     Case IMethodResult.MethodResultStatus.OpenAgain
                         Dim mreditbox As DialogResult
                         Dim fNew As SubscriberQueryExampleEdit
@@ -456,6 +454,7 @@ Public Class SubscriberQueryExampleEdit
                             fNew.OpenForm(CInt(Me.Id))
                             fNew.Text = "Re-opened: " & fNew.Text
                             fNew = Nothing
+                            Return False
                         Else
                             Return False
                         End If

@@ -845,8 +845,7 @@ Public Class SubscriptionEdit
             mSysArgs.ShowErr(Me, result)
             Return False
           Case IMethodResult.MethodResultStatus.Duplicate
-            ' On OK the record is opened in another window and this save counts as done, so the
-            ' timestamp below is still taken.
+            ' On OK the record is opened in another window. Either way this save returns False.
             Dim dlgResult As DialogResult = MessageBoxShow(result.ErrorMessage + vbCrLf + "Re-open this record now?",
                                                             Me.Text,
                                                             MessageBoxButtons.OKCancel,
@@ -856,6 +855,7 @@ Public Class SubscriptionEdit
               userCtrl.OpenForm(OutputSubscriptionId)
               userCtrl.Text = "Re-opened: " + userCtrl.Text
               userCtrl = Nothing
+              Return False
             Else
               Return False
             End If

@@ -492,9 +492,8 @@ Public Class SubscriptionEditControl
                     Case Torvovia.Interfaces.IMethodResult.MethodResultStatus.Failed
                         Me.mSysArgs.ShowErr(Me, objResult)
                         Return False
-                    ' On OK, a second edit form opens on the same Id and this method carries on as
-                    ' if the save had succeeded: Id, state and RecordSaved are still updated.
-                    ' Cancel leaves the record dirty and returns False.
+                    ' On OK, a second edit form opens on the same Id. OK and Cancel both leave the
+                    ' record dirty and return False.
                     Case Torvovia.Interfaces.IMethodResult.MethodResultStatus.RecordLocked
                         ' Record locked!
                         ' open record to see who has locked it
@@ -506,6 +505,7 @@ Public Class SubscriptionEditControl
 
                             objNewForm.OpenForm(CInt(Me.Id))
                             objNewForm.Text = "Re-opened: " & objNewForm.Text
+                            Return False
                         Else
                             Return False
                         End If

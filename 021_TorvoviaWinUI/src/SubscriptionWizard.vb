@@ -775,9 +775,8 @@ Public Class SubscriptionWizard
                     Case IMethodResult.MethodResultStatus.RecordSavedExceptionOccured
                         mSysArgs.ShowErr(Me, methodResult)
                         Return False
-                    ' Choosing OK opens the record in a separate SubscriptionEdit form and then
-                    ' falls through, so this method still returns True and the remaining saves go
-                    ' ahead.
+                    ' Choosing OK opens the record in a separate SubscriptionEdit form, and this
+                    ' method returns False either way, so the remaining saves do not go ahead.
                     Case IMethodResult.MethodResultStatus.RecordSavedOutOfConcurrency   'Re-Open record:
                         Dim dr As DialogResult = MessageBoxShow(methodResult.ErrorMessage & vbCrLf & "Re-open this record now?",
                                                 Text, _
@@ -788,6 +787,7 @@ Public Class SubscriptionWizard
                             subscriptionEdit.OpenForm(SubscriptionId)
                             subscriptionEdit.Text = "Re-opened: " & subscriptionEdit.Text
                             subscriptionEdit = Nothing
+                            Return False
                         Else
                             Return False
                         End If
@@ -1034,8 +1034,8 @@ Public Class SubscriptionWizard
                     Case IMethodResult.MethodResultStatus.RecordSavedExceptionOccured
                         mSysArgs.ShowErr(Me, methodResult)
                         Return False
-                    ' Choosing OK opens a separate OutputSubscriptionEdit form and falls through,
-                    ' so this method still returns True.
+                    ' Choosing OK opens a separate OutputSubscriptionEdit form, and this method
+                    ' returns False either way.
                     Case IMethodResult.MethodResultStatus.RecordSavedOutOfConcurrency   'Re-Open record:
                         Dim dr As DialogResult = MessageBoxShow(methodResult.ErrorMessage & vbCrLf & "Re-open this record now?",
                                                 Text, _
@@ -1046,6 +1046,7 @@ Public Class SubscriptionWizard
                             outputSubscriptionEdit.OpenForm(OutputSubscriptionId)
                             outputSubscriptionEdit.Text = "Re-opened: " & outputSubscriptionEdit.Text
                             outputSubscriptionEdit = Nothing
+                            Return False
                         Else
                             Return False
                         End If

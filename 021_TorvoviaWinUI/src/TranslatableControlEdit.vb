@@ -65,7 +65,7 @@ Partial Public Class TranslatableControlEdit
     End Sub
 
     Private Sub TranslatableControlEdit_IdChanged(ByVal value As Object) _
-        Handles Me.IdChanged
+        Handles TranslatableControlLayoutEditControl1.IdChanged
 
         Try
             BaseTabsRefresh()

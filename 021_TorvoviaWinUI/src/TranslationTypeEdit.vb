@@ -320,6 +320,7 @@ Public Class TranslationTypeEdit : Inherits BaseForms.BaseEditForm
             'Failure to Open, report could be error or "record is being edited on" message.
             'OpenRecord error handled the message, so calmly close this form without further action.
             Close()
+            TranslationTypeEdit_FormClosed(Me, New FormClosedEventArgs(CloseReason.None))
             Return
         End If
         'Success to Open
@@ -430,8 +431,8 @@ Public Class TranslationTypeEdit : Inherits BaseForms.BaseEditForm
                     mSysArgs.ShowErr(Me, rMethodResult)
                     Return False
                 Case Interfaces.IMethodResult.MethodResultStatus.RecordConcurrency
-                    ' OK opens a second edit window on the same Id. Cancel returns False and keeps
-                    ' this form's values.
+                    ' OK opens a second edit window on the same Id. OK and Cancel both return False
+                    ' and keep this form's values.
                     Dim dResult = XtraMessageBox.Show(rMethodResult.ErrorMessage & vbNewLine & "Re-open this record now?", Me.Text, MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
                     If dResult = Windows.Forms.DialogResult.OK Then
                         Dim NewTranslationTypeEdit As TranslationTypeEdit = New TranslationTypeEdit(mSysArgs)
@@ -439,6 +440,7 @@ Public Class TranslationTypeEdit : Inherits BaseForms.BaseEditForm
                         NewTranslationTypeEdit.Text = "Re-opened: " & NewTranslationTypeEdit.Text
                         'Let NewTranslationTypeEdit Dispose itself, unless you want to do NewTranslationTypeEdit.Dispose() yourself.
                         NewTranslationTypeEdit = Nothing
+                        Return False
                     Else
                         Return False
                     End If

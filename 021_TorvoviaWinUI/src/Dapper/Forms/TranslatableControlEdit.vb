@@ -117,6 +117,7 @@ Public Class TranslatableControlEdit
         ' has already shown the error.
         If Not OpenRecord(id) Then
             Me.Close()
+            TranslatableControlEdit_FormClosed(Me, New FormClosedEventArgs(CloseReason.None))
             Exit Sub
         End If
 

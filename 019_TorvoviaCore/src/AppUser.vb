@@ -823,7 +823,7 @@ Partial Public Class AppUser
         MyDb.AddInParameter(MyDbCommand, FieldNames.UseEnterKeyAsTab, DbType.Boolean, Me.UseEnterKeyAsTab)
         MyDb.AddInParameter(MyDbCommand, FieldNames.Activated, DbType.Boolean, Me.Activated)
 
-        MyDb.AddInParameter(MyDbCommand, FieldNames.DeletedDate, DbType.Date, Me.DeletedDate)
+        MyDb.AddInParameter(MyDbCommand, FieldNames.DeletedDate, DbType.DateTime, Me.DeletedDate)
         MyDb.AddInParameter(MyDbCommand, FieldNames.IsLdapUser, DbType.Boolean, Me.IsLdapUser)
         MyDb.AddInParameter(MyDbCommand, FieldNames.AllowStatisticsAccess, DbType.Boolean, Me.AllowStatisticsAccess)
 

@@ -560,7 +560,7 @@ Partial Public Class AppUserGroup
 
     Protected Overrides Sub SaveRecordDbCommandCreateAddParameters(ByRef MyDb As Database, ByVal MyDbCommand As DbCommand, bIsInsert As Boolean)
         MyDb.AddInParameter(MyDbCommand, DISPLAY_FIELDNAME, DbType.String, Me.AppUserGroupName) 'NVARCHAR
-        MyDb.AddInParameter(MyDbCommand, "DeletedDate", DbType.Date, Me.DeletedDate)
+        MyDb.AddInParameter(MyDbCommand, "DeletedDate", DbType.DateTime, Me.DeletedDate)
         MyDb.AddInParameter(MyDbCommand, "LDAPSamAccountName", DbType.String, LdapSamAccountName)
 
         'important only to specify size for BINARY Parameters

@@ -517,7 +517,7 @@ Imports System.ComponentModel.DataAnnotations
 
 		MyDb.AddInParameter(MyDbCommand, DISPLAY_FIELDNAME, DbType.AnsiString, Me.AppUserTypeName)
 		' Audit fields
-		MyDb.AddInParameter(MyDbCommand, "DeletedDate", DbType.Date, Me.DeletedDate)
+		MyDb.AddInParameter(MyDbCommand, "DeletedDate", DbType.DateTime, Me.DeletedDate)
 		MyDb.AddInParameter(MyDbCommand, "IsProtected", DbType.Boolean, Me.IsProtected)
 
 		' The cast to SqlCommand requires a SQL Server database. On insert there is no stamp yet,

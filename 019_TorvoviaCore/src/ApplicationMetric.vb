@@ -912,7 +912,7 @@ Partial Public Class ApplicationMetric
 #Region "ListAs..."
 
   Public Function ListAsDataTable() As System.Data.DataTable
-    Return ListAsDataTable(New AppUserType.FilterArguments)
+    Return ListAsDataTable(New ApplicationMetric.FilterArguments)
   End Function
 
   Public Function ListAsDataTable(filterArgs As IFilterArguments) As DataTable
@@ -998,6 +998,8 @@ Partial Public Class ApplicationMetric
       Return rtn
     Catch ex As Exception
       Throw ex
+    Finally
+      dbCommand.Dispose()
     End Try
   End Function
 

@@ -509,7 +509,7 @@ Partial Public Class ApplicationMetricActivity
 
 
     Public Function ListAsDataTable() As DataTable
-        Return ListAsDataTable(New AppUserType.FilterArguments)
+        Return ListAsDataTable(New ApplicationMetricActivity.FilterArguments)
 
     End Function
 

@@ -195,11 +195,10 @@ Partial Public Class Audit
 				_auditAction.AddNew()
 			End If
 			With _auditAction
-				' AuditActionId must hold a value here; reading .Value of an empty Nullable throws
-				' InvalidOperationException.
-				If (.ID Is Nothing And Not IsDBNull(AuditActionId.Value)) OrElse CInt(.ID) = AuditActionId.Value Then
+				' An empty AuditActionId gives a blank record, like -1.
+				If AuditActionId.HasValue AndAlso .ID IsNot Nothing AndAlso CInt(.ID) = AuditActionId.Value Then
 					'Ok we have the correct record open already
-				ElseIf AuditActionId = -1 Then
+				ElseIf Not AuditActionId.HasValue OrElse AuditActionId.Value = -1 Then
 					.AddNew()
 				Else
 					Dim methodResult As IMethodResult = .OpenRecord(AuditActionId)
@@ -271,16 +270,16 @@ Partial Public Class Audit
 	Public ReadOnly Property AppUser() As AppUser
 		Get
 			' This works like AuditAction: the record is cached and reopened when AppUserId
-			' changes. An id of -1 gives a blank record, and a failed open clears the cache and
-			' throws. AppUserId must hold a value.
+			' changes. An empty id or -1 gives a blank record, and a failed open clears the cache
+			' and throws.
 			If _appUser Is Nothing Then
 				_appUser = New AppUser(mSysArgs, mDbTransaction)
 				_appUser.AddNew()
 			End If
 			With _appUser
-				If (.ID Is Nothing And Not IsDBNull(AppUserId.Value)) OrElse CInt(.ID) = AppUserId.Value Then
+				If AppUserId.HasValue AndAlso .ID IsNot Nothing AndAlso CInt(.ID) = AppUserId.Value Then
 					'Ok we have the correct record open already
-				ElseIf AppUserId = -1 Then
+				ElseIf Not AppUserId.HasValue OrElse AppUserId.Value = -1 Then
 					.AddNew()
 				Else
 					Dim methodResult As IMethodResult = .OpenRecord(AppUserId)

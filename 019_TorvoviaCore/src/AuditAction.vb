@@ -428,7 +428,7 @@ Private Const LIST_SQL_ORDER_BY As String = " ORDER BY AuditActionName"
 
     Protected Overrides Sub SaveRecordDbCommandCreateAddParameters(ByRef MyDb As Database, MyDbCommand As Common.DbCommand, bIsInsert As Boolean)
         MyDb.AddInParameter(MyDbCommand, AuditAction.DISPLAY_FIELDNAME, DbType.AnsiString, Me.AuditActionName)
-        MyDb.AddInParameter(MyDbCommand, "DeletedDate", DbType.Date, Me.DeletedDate)
+        MyDb.AddInParameter(MyDbCommand, "DeletedDate", DbType.DateTime, Me.DeletedDate)
         Dim ConcurTimeStamp As System.Data.SqlClient.SqlParameter = DirectCast(MyDbCommand, System.Data.SqlClient.SqlCommand).Parameters.Add("@ConcurTimeStamp", SqlDbType.Binary, 14)
         If bIsInsert Then
             ' On insert the row has no timestamp yet, so only the value the database generates is

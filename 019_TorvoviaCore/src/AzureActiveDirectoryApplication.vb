@@ -473,7 +473,7 @@ Public Overrides Function GetModuleTableData() As Interfaces.ModuleTableDataValu
     End Function
 
     Public Function ListAsDataTable() As DataTable
-        Return ListAsDataTable(New AppUserType.FilterArguments)
+        Return ListAsDataTable(New AzureActiveDirectoryApplication.FilterArguments)
     End Function
     Public Function ListAsDataTable(filterArgs As Interfaces.IFilterArguments) As DataTable
         Dim selectSql As String

@@ -1300,9 +1300,7 @@ Partial Public Class DeliveryFormat
     ''' </summary>
     Public Function ListAsDeliveryFormats() As List(Of DeliveryFormat)
 
-        ' Passes Nothing, unlike DeliveryFormats(), which passes a new FilterArguments with
-        ' its default DeletedDate parameter.
-        Return ListAsDeliveryFormats(Nothing)
+        Return ListAsDeliveryFormats(New FilterArguments)
 
     End Function
 

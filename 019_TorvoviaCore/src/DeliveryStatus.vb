@@ -1065,7 +1065,7 @@ Partial Public Class DeliveryStatus
 	End Function
 
 	Public Function ListAsDeliveryStatuss() As List(Of DeliveryStatus)
-		Return ListAsDeliveryStatuss(Nothing)
+		Return ListAsDeliveryStatuss(New FilterArguments)
 	End Function
 
 	''' <summary>

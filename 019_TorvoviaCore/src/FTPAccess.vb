@@ -757,6 +757,12 @@ Partial Public Class FtpAccess : Inherits WelteLix.BaseBusinessClass
                 Dim id As Integer = datRow.Item(0)
 
                 If obj.OpenRecord(id).Result <> Interfaces.IMethodResult.MethodResultStatus.Success Then obj.AddNew()
+                obj.FtpAddress = datRow("FTP Address").ToString()
+                obj.Active = Not IsDBNull(datRow("Active")) AndAlso CBool(datRow("Active"))
+                obj.FtpWildCardFetch = datRow("FTP Wild Card Fetch").ToString()
+                obj.SourceOrDestinationFolder = datRow("Source Or Destination Folder").ToString()
+                If Not IsDBNull(datRow("Next Run")) Then obj.NextRun = datRow("Next Run")
+                If Not IsDBNull(datRow("Deleted Date")) Then obj.DeletedDate = datRow("Deleted Date")
 
                 Dim mr As Interfaces.IMethodResult = obj.SaveRecord(broadCastEvents)
                 ' One failing row does not stop the rest. All error messages are collected and
@@ -779,7 +785,7 @@ Partial Public Class FtpAccess : Inherits WelteLix.BaseBusinessClass
     End Function
 
     Public Function ListAsDataTable() As DataTable
-        Return ListAsDataTable(New AppUserType.FilterArguments)
+        Return ListAsDataTable(New FtpAccess.FilterArguments)
     End Function
     Public Function ListAsDataTable(ByVal filterArgs As Interfaces.IFilterArguments) As DataTable
         Dim datTable As DataTable
@@ -854,6 +860,8 @@ Partial Public Class FtpAccess : Inherits WelteLix.BaseBusinessClass
             Return list
         Catch ex As Exception
             Throw ex
+        Finally
+            cmd.Dispose()
         End Try
     End Function
 

@@ -699,7 +699,7 @@ Partial Public Class FtpAccessLog
 	End Function
 
 	Public Function ListAsDataTable() As System.Data.DataTable
-		Return ListAsDataTable(New AppUserType.FilterArguments)
+		Return ListAsDataTable(New FtpAccessLog.FilterArguments)
 	End Function
 
 	Public Function ListAsDataTable(ByVal filterArgs As Interfaces.IFilterArguments) As System.Data.DataTable
@@ -773,6 +773,8 @@ Partial Public Class FtpAccessLog
 			Return result
 		Catch ex As Exception
 			Throw ex
+		Finally
+			cmd.Dispose()
 		End Try
 	End Function
 

@@ -378,6 +378,9 @@ Partial Public Class FtpAccessLogType
           Dim rowId As Integer = CType(row(0), Integer)
           Dim result As IMethodResult = .OpenRecord(rowId)
           If result.Result <> MethodResultStatus.Success Then .AddNew()
+          .FtpAccessLogTypeCode = row("FTPAccess Log Type Code").ToString()
+          .FtpAccessLogTypeDescription = row("FTPAccess Log Type Description").ToString()
+          If Not IsDBNull(row("Deleted Date")) Then .DeletedDate = row("Deleted Date")
           result = .SaveRecord(broadCastEvents)
           ' Failures are collected per row, so one bad row does not stop the rest. All messages
           ' are returned together.

@@ -63,7 +63,7 @@ Public Class LogWriter
         If (LineNotTimed) Then
             sw.WriteLine(szLogLine)
         Else
-            sw.WriteLine(Format(Now(), "hh:mm:ss") & " : " & szLogLine)
+            sw.WriteLine(Format(Now(), "HH:mm:ss") & " : " & szLogLine)
         End If
         mszLastLogLine = szLogLine
     End Sub

@@ -338,7 +338,7 @@ Partial Public Class ObjectSecurityGroup
 
         'Save Changes
         Try
-            Dim myDbCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
+            Using myDbCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
             ' For an update the WHERE also requires the loaded ConcurTimeStamp. A row changed
             ' by another writer since it was read therefore gives 0 affected rows, the caller
             ' gets NoChanges, and ReOpenRequired is set.
@@ -374,6 +374,7 @@ Partial Public Class ObjectSecurityGroup
 
             'Return success message
             updateResult.Result = IMethodResult.MethodResultStatus.OK
+            End Using
 
         Catch ex As Exception
             updateResult = New MethodResult("Error Saving Object Security Group", ex)

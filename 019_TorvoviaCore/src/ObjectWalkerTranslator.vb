@@ -177,13 +177,13 @@ Public Class ObjectWalkerTranslator
     End Function
     Private Function TranslateTextUsingRegXReplace(ByVal messageString As String) As String
 
-        ' Entries apply in cache order, each to the previous result. FindText goes into the
-        ' pattern unescaped, and an entry whose pattern fails is skipped by the empty Catch.
+        ' Entries apply in cache order, each to the previous result. FindText is matched
+        ' literally as a whole word.
         For Each item As UITranslationDataSet.TranslationTextRow In WalkerLink.Cache.TranslationText
             If item.TranslationTypeID = TranslationId Then
 
                 Try
-                    messageString = Text.RegularExpressions.Regex.Replace(messageString, String.Concat("\b", item.FindText, "\b"), item.ReplaceText, Text.RegularExpressions.RegexOptions.IgnoreCase)
+                    messageString = Text.RegularExpressions.Regex.Replace(messageString, String.Concat("\b", Text.RegularExpressions.Regex.Escape(item.FindText), "\b"), item.ReplaceText, Text.RegularExpressions.RegexOptions.IgnoreCase)
                 Catch
                 End Try
             End If

@@ -498,7 +498,7 @@ Partial Public Class PivotReportingTemplateGroup
 
 #Region "List Methods"
     Public Shadows Function ListAsDataTable() As DataTable
-        Return ListAsDataTable(New AppUserType.FilterArguments)
+        Return ListAsDataTable(New PivotReportingTemplateGroup.FilterArguments)
     End Function
 
     Public Shadows Function ListAsDataTable(ByVal filterArgs As Interfaces.IFilterArguments) As DataTable

@@ -467,7 +467,7 @@ Partial Public Class PurgeTable
         End If
 
         Try
-            Dim cmd As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
+            Using cmd As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
 
             ' Zero affected rows means the WHERE clause found no row with this ID and
             ' timestamp.
@@ -500,6 +500,7 @@ Partial Public Class PurgeTable
                 result.Result = IMethodResult.MethodResultStatus.Valid
 
             End If
+            End Using
 
         Catch ex As Exception
             result = New MethodResult("Error Saving Purge Table", ex)

@@ -190,7 +190,7 @@ Public Module RadExtensions
 
                 Case DbType.Guid
                     strDataType = "uniqueidentifier"
-                    strValue = "'" & CType(param.Value, Guid).ToString() & "'"
+                    strValue = If(IsDBNull(param.Value), "null", "'" & CType(param.Value, Guid).ToString() & "'")
 
                 Case DbType.Int32
                     strDataType = "int"

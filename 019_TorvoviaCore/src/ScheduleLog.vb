@@ -1433,9 +1433,7 @@ Partial Public Class ScheduleLog
 
   Public Function ListAsScheduleLogs() As List(Of ScheduleLog)
 
-    ' Unlike ScheduleLogs(), no FilterArguments is built here, so no default DeletedDate
-    ' parameter is added.
-    Return ListAsScheduleLogs(Nothing)
+    Return ListAsScheduleLogs(New FilterArguments)
 
   End Function
 

@@ -783,9 +783,7 @@ Public Partial Class ScheduleLogImportance
 #Region "     List As List Of Business "
 
   Public Function ListAsScheduleLogImportances() As List(Of ScheduleLogImportance)
-    ' Passes Nothing rather than a new FilterArguments, so the constructor's default
-    ' deleted-date parameter is not added, unlike ScheduleLogImportances().
-    Return ListAsScheduleLogImportances(Nothing)
+    Return ListAsScheduleLogImportances(New FilterArguments)
   End Function
 
   Private Function ListAsScheduleLogImportances(filterArgs As Interfaces.IFilterArguments) As List(Of ScheduleLogImportance)

@@ -83,4 +83,24 @@ Public Class CoreDatabaseTests
         Assert.False(edited.RecordExists(value.ID))
     End Sub
 
+    <Fact>
+    Public Sub ATextTokenEditedInItsGridTableIsSavedWithTheEdit()
+        Dim token As New TextToken(_app.SysArgs)
+        token.AddNew()
+        token.TextTokenName = "PackDate"
+        token.ReplacementValue = "dd/MM/yyyy"
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, token.SaveRecord().Result)
+
+        Dim args As New TextToken.FilterArguments
+        args.TextTokenName = "PackDate"
+        Dim grid = CType(New TextToken(_app.SysArgs).FetchList(args, "", True), System.Data.DataTable)
+        grid.Rows(0)("Replacement Value") = "yyyy-MM-dd"
+        Dim errMsg As String = ""
+        Assert.True(New TextToken(_app.SysArgs).SaveDataTableChanges(grid.GetChanges(), False, errMsg), errMsg)
+
+        Dim reread As New TextToken(_app.SysArgs)
+        Assert.Equal(IMethodResult.MethodResultStatus.Success, reread.OpenRecord(token.Id).Result)
+        Assert.Equal("yyyy-MM-dd", reread.ReplacementValue)
+    End Sub
+
 End Class

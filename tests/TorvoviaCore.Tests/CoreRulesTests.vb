@@ -102,4 +102,41 @@ Public Class CoreRulesTests
         Assert.NotEqual(secret, RadEncrypt.SimpleEncrypt(RadEncrypt.EncryptMethodIndex.UserName, plain))
     End Sub
 
+    <Fact>
+    Public Sub AWorkerJobThatSetsNoResultFinishesWithoutThrowing()
+        Dim job As New NoResultJob()
+        Dim worker As New Torvovia.Core.Logging.Worker(job, Torvovia.Core.Logging.Worker.LoggingModeIndex.Off)
+
+        worker.DoWork(False)
+
+        Assert.True(job.Ran)
+        Assert.Null(job.WorkResult)
+    End Sub
+
+    ''' <summary>A job that does its work and leaves WorkResult unset.</summary>
+    Public Class NoResultJob
+        Implements IJob
+        Public Event ProgressChanged(message As String, progress As Integer) Implements IJob.ProgressChanged
+        Public Event WriteLogMessage(message As String) Implements IJob.WriteLogMessage
+        Public Event LogSubStep(stepName As String, starting As Boolean, optionalMessage As String) Implements IJob.LogSubStep
+        Public Property Ran As Boolean
+        Public Sub DoWork() Implements IJob.DoWork
+            Ran = True
+        End Sub
+        Public Sub CancelWork() Implements IJob.CancelWork
+        End Sub
+        Public ReadOnly Property LogType As String = "Test" Implements IJob.LogType
+        Public ReadOnly Property JobName As String = "NoResultJob" Implements IJob.JobName
+        Public ReadOnly Property SupportsCancel As Boolean Implements IJob.SupportsCancel
+        Public Property WorkResult As IMethodResult Implements IJob.WorkResult
+        Public Property SysArgs As ISystemArguments Implements IJob.SysArgs
+    End Class
+
+    <Fact>
+    Public Sub ScriptVersionsCompareEveryPart()
+        Assert.True(Torvovia.Core.Data.SQLServerClient.IsVersionIsGreaterThan("8.1.1.5", "8.1.1.4"))
+        Assert.True(Torvovia.Core.Data.SQLServerClient.IsVersionIsGreaterThan("7", "6.617"))
+        Assert.False(Torvovia.Core.Data.SQLServerClient.IsVersionIsGreaterThan("8.2", "8.2"))
+    End Sub
+
 End Class

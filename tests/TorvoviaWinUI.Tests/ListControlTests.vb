@@ -212,4 +212,52 @@ Public Class ListControlTests
         Assert.NotEqual(Torvovia.Interfaces.Constants.EmptyDateValue, deleted.DeletedDate)
     End Sub
 
+    <Fact>
+    Public Sub TheEmailFormOpensForTheSeededAdministratorWhoHasNoEmailAddress()
+        Dim coreApp As New CoreApplication(
+            $"Data Source=127.0.0.1,1433;Initial Catalog=UiTest{Guid.NewGuid().ToString("N").Substring(0, 8)};User ID=sa;Password=sa", False)
+        Assert.True(coreApp.Login("admin", "admin", False))
+        Dim winApp As New Torvovia.WinUI.Application(coreApp)
+
+        ' The seeded administrator's EmailAddress is ''.
+        Using form As New Torvovia.WinUI.EmailForm(coreApp.SysArgs)
+            form.OpenForm(1, False)
+            Assert.True(form.Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AGroupSaveThatClashesAndIsReopenedReturnsFalseAndStaysDirty()
+        Dim coreApp As New CoreApplication(
+            $"Data Source=127.0.0.1,1433;Initial Catalog=UiTest{Guid.NewGuid().ToString("N").Substring(0, 8)};User ID=sa;Password=sa", False)
+        Assert.True(coreApp.Login("admin", "admin", False))
+        Dim winApp As New Torvovia.WinUI.Application(coreApp)
+
+        Using edit As New Torvovia.WinUI.AppUserGroupEdit(coreApp.SysArgs)
+            edit.OpenForm(1)
+            edit.AppUserGroupName = "Admins"
+            ' Someone else saves the same group first.
+            Dim other As New AppUserGroup(coreApp.SysArgs)
+            Assert.Equal(IMethodResult.MethodResultStatus.Success, other.OpenRecord(1).Result)
+            other.AppUserGroupName = "Managers"
+            Assert.Equal(IMethodResult.MethodResultStatus.Success, other.SaveRecord().Result)
+
+            ' The clash asks to re-open: answered OK as soon as it shows.
+            Dim answer As New Timer With {.Interval = 200}
+            AddHandler answer.Tick, Sub()
+                                        For Each f As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                                            f.DialogResult = DialogResult.OK
+                                        Next
+                                    End Sub
+            answer.Start()
+            Assert.False(edit.SaveRecord())
+            answer.Stop()
+            Assert.True(edit.IsDirty)
+            Assert.StartsWith("Re-opened: ", System.Windows.Forms.Application.OpenForms.OfType(Of Torvovia.WinUI.AppUserGroupEdit)().Single(Function(f) f IsNot edit).Text)
+        End Using
+        For Each f As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().ToList()
+            f.Close()
+        Next
+    End Sub
+
 End Class

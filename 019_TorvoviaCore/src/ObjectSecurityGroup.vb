@@ -338,7 +338,7 @@ Partial Public Class ObjectSecurityGroup
 
         'Save Changes
         Try
-            Dim myDbCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
+            Using myDbCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
             ' For an update the WHERE also requires the loaded ConcurTimeStamp. A row changed
             ' by another writer since it was read therefore gives 0 affected rows, the caller
             ' gets NoChanges, and ReOpenRequired is set.
@@ -374,6 +374,7 @@ Partial Public Class ObjectSecurityGroup
 
             'Return success message
             updateResult.Result = IMethodResult.MethodResultStatus.OK
+            End Using
 
         Catch ex As Exception
             updateResult = New MethodResult("Error Saving Object Security Group", ex)
@@ -475,7 +476,7 @@ Partial Public Class ObjectSecurityGroup
         ' AnsiString.
         MyDb.AddInParameter(MyDbCommand, DISPLAY_FIELDNAME, DbType.AnsiString, Me.ObjectSecurityGroupName)
         'User defined fields
-        MyDb.AddInParameter(MyDbCommand, "DeletedDate", DbType.Date, Me.DeletedDate)
+        MyDb.AddInParameter(MyDbCommand, "DeletedDate", DbType.DateTime, Me.DeletedDate)
 
         ''Concurrency
         '    'add the Concurrency timestamp parameter
@@ -1150,7 +1151,11 @@ Partial Public Class ObjectSecurityGroup
         For Each i In items
             i.Clone()
             i.ObjectSecurityGroupId = destinationSecurityGroupId
-            i.SaveRecord(False)
+            Dim saveResult As IMethodResult = i.SaveRecord(False)
+            If saveResult.Result <> IMethodResult.MethodResultStatus.Ok Then
+                errMsg = "Unable to copy a security item to the destination group."
+                Return False
+            End If
         Next
 
         Return True

@@ -473,6 +473,9 @@ Partial Public Class PivotReportingTemplateGroup
                 If x.OpenRecord(rowId).Result <> IMethodResult.MethodResultStatus.SuccessWasExpected Then
                     x.AddNew()
                 End If
+                x.GroupName = Convert.ToString(row("Group Name"))
+                x.GroupColour = Data.Nz(Of Integer)(row("Group Colour"), 0)
+                x.SortOrder = Data.Nz(Of Integer)(row("Sort Order"), 0)
                 Dim methResult As IMethodResult = x.SaveRecord(broadCastEvents)
                 If methResult.Result <> IMethodResult.MethodResultStatus.SuccessWasExpected Then
                     sbErrMsgs.AppendLine(methResult.ErrorMessage)
@@ -495,7 +498,7 @@ Partial Public Class PivotReportingTemplateGroup
 
 #Region "List Methods"
     Public Shadows Function ListAsDataTable() As DataTable
-        Return ListAsDataTable(New AppUserType.FilterArguments)
+        Return ListAsDataTable(New PivotReportingTemplateGroup.FilterArguments)
     End Function
 
     Public Shadows Function ListAsDataTable(ByVal filterArgs As Interfaces.IFilterArguments) As DataTable

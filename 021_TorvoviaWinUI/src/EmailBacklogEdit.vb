@@ -46,10 +46,10 @@ Public Class EmailBacklogEdit : Inherits BaseForms.BaseEditForm
 
     Private Sub EmailBacklogEdit_DoSaveRecord(ByRef cancel As Boolean) Handles Me.DoSaveRecord
         Try
-            ' Cancel is set only when SaveRecord returns False. An exception is shown and leaves
-            ' cancel unchanged.
+            ' Cancel is set when SaveRecord returns False or throws.
             cancel = Not Me.SaveRecord()
         Catch ex As Exception
+            cancel = True
             Me.mSysArgs.ShowErr(System.Reflection.MethodInfo.GetCurrentMethod.Name, ex)
         End Try
     End Sub
@@ -119,8 +119,9 @@ Public Class EmailBacklogEdit : Inherits BaseForms.BaseEditForm
     Public Sub New(ByVal businessObject As EmailBacklog, ByVal listSource As IFormListHelper)
         MyBase.New()
         Me.InitializeComponent()
-        ' Only the SysArgs of businessObject is taken. NewCommon supplies the data object.
+        ' businessObject becomes the data object, and NewCommon takes its SysArgs.
         If businessObject Is Nothing Then Throw New ArgumentNullException("businessObject", "businessObject is null.")
+        Me.DataObject = businessObject
         Me.NewCommon(businessObject.SysArgs, listSource)
     End Sub
 
@@ -321,6 +322,7 @@ Public Class EmailBacklogEdit : Inherits BaseForms.BaseEditForm
         ' without being displayed.
         If Not Me.OpenRecord(id) Then
             Me.Close()
+            EmailBacklogEdit_FormClosed(Me, New FormClosedEventArgs(CloseReason.None))
             Exit Sub
         End If
         Me.BaseTabsRefresh()

@@ -56,6 +56,7 @@ Public Class TranslatableControlEdit
             Throw New ArgumentNullException("businessObject", "businessObject is null.")
         End If
 
+        Me.BusinessObject = businessObject
         NewCommon(businessObject.SysArgs, listSource)
     End Sub
 
@@ -116,6 +117,7 @@ Public Class TranslatableControlEdit
         ' has already shown the error.
         If Not OpenRecord(id) Then
             Me.Close()
+            TranslatableControlEdit_FormClosed(Me, New FormClosedEventArgs(CloseReason.None))
             Exit Sub
         End If
 

@@ -339,41 +339,41 @@ Partial Public Class ObjectSecurityGroup
         'Save Changes
         Try
             Using myDbCommand As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
-            ' For an update the WHERE also requires the loaded ConcurTimeStamp. A row changed
-            ' by another writer since it was read therefore gives 0 affected rows, the caller
-            ' gets NoChanges, and ReOpenRequired is set.
-            If ExecuteNonQuery(mSysArgs, mDbTransaction, myDbCommand) = 0 Then
-                ReOpenRequired = True
-                saveResult = New MethodResult(IMethodResult.MethodResultStatus.NoChanges)
-                Return saveResult
-            End If
+                ' For an update the WHERE also requires the loaded ConcurTimeStamp. A row changed
+                ' by another writer since it was read therefore gives 0 affected rows, the caller
+                ' gets NoChanges, and ReOpenRequired is set.
+                If ExecuteNonQuery(mSysArgs, mDbTransaction, myDbCommand) = 0 Then
+                    ReOpenRequired = True
+                    saveResult = New MethodResult(IMethodResult.MethodResultStatus.NoChanges)
+                    Return saveResult
+                End If
 
-            If mbIsNew Then
-                ' ReturnId is SCOPE_IDENTITY() or, with IdentityInsertOn, the supplied ID.
-                mDataRow("ObjectSecurityGroupId") = CInt(mDb.GetParameterValue(myDbCommand, "ReturnId"))
-            End If
-            ' The new timestamp must be kept, since the next update matches on it in its WHERE
-            ' clause.
-            mDataRow("ConcurTimeStamp") = mDb.GetParameterValue(myDbCommand, "ConcurTimeStamp")
+                If mbIsNew Then
+                    ' ReturnId is SCOPE_IDENTITY() or, with IdentityInsertOn, the supplied ID.
+                    mDataRow("ObjectSecurityGroupId") = CInt(mDb.GetParameterValue(myDbCommand, "ReturnId"))
+                End If
+                ' The new timestamp must be kept, since the next update matches on it in its WHERE
+                ' clause.
+                mDataRow("ConcurTimeStamp") = mDb.GetParameterValue(myDbCommand, "ConcurTimeStamp")
 
-            ' Called before AcceptChanges, while the row still holds both its original and its
-            ' current values.
-            SaveRecordAudit(ev)
+                ' Called before AcceptChanges, while the row still holds both its original and its
+                ' current values.
+                SaveRecordAudit(ev)
 
-            'save changes to the DataRow
-            mDataRow.AcceptChanges()
+                'save changes to the DataRow
+                mDataRow.AcceptChanges()
 
-            'notify that this record has changed
-            If broadCastEvents Then Broadcast(ev, ID)
+                'notify that this record has changed
+                If broadCastEvents Then Broadcast(ev, ID)
 
-            'post-save updates
-            OldId = ID
+                'post-save updates
+                OldId = ID
 
-            'we are no longer newly created
-            mbIsNew = False
+                'we are no longer newly created
+                mbIsNew = False
 
-            'Return success message
-            updateResult.Result = IMethodResult.MethodResultStatus.OK
+                'Return success message
+                updateResult.Result = IMethodResult.MethodResultStatus.OK
             End Using
 
         Catch ex As Exception

@@ -469,37 +469,37 @@ Partial Public Class PurgeTable
         Try
             Using cmd As DbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
 
-            ' Zero affected rows means the WHERE clause found no row with this ID and
-            ' timestamp.
-            If Data.ExecuteNonQuery(mSysArgs, mDbTransaction, cmd) = 0 Then
-                ReOpenRequired = True
-                Return New MethodResult(IMethodResult.MethodResultStatus.NotUpdated)
-            Else
+                ' Zero affected rows means the WHERE clause found no row with this ID and
+                ' timestamp.
+                If Data.ExecuteNonQuery(mSysArgs, mDbTransaction, cmd) = 0 Then
+                    ReOpenRequired = True
+                    Return New MethodResult(IMethodResult.MethodResultStatus.NotUpdated)
+                Else
 
-                ' Only a new record takes its ID from ReturnId; an update keeps the ID it
-                ' already has.
-                If mbIsNew Then mDataRow("PurgeTableID") = CInt(mDb.GetParameterValue(cmd, "ReturnId"))
+                    ' Only a new record takes its ID from ReturnId; an update keeps the ID it
+                    ' already has.
+                    If mbIsNew Then mDataRow("PurgeTableID") = CInt(mDb.GetParameterValue(cmd, "ReturnId"))
 
-                ' The new timestamp is kept so that a later update of this same instance
-                ' passes the concurrency check.
-                If "ConcurTimeStamp".Length > 0 Then mDataRow("ConcurTimeStamp") = mDb.GetParameterValue(cmd, "ConcurTimeStamp")
-
-
-                SaveRecordAudit(saveAction)
+                    ' The new timestamp is kept so that a later update of this same instance
+                    ' passes the concurrency check.
+                    If "ConcurTimeStamp".Length > 0 Then mDataRow("ConcurTimeStamp") = mDb.GetParameterValue(cmd, "ConcurTimeStamp")
 
 
-                ' AcceptChanges marks the row Unchanged. OldId then takes the saved ID so that
-                ' the next update addresses this row.
-                mDataRow.AcceptChanges()
-                If broadCastEvents Then
-                    Broadcast(saveAction, ID)
+                    SaveRecordAudit(saveAction)
+
+
+                    ' AcceptChanges marks the row Unchanged. OldId then takes the saved ID so that
+                    ' the next update addresses this row.
+                    mDataRow.AcceptChanges()
+                    If broadCastEvents Then
+                        Broadcast(saveAction, ID)
+                    End If
+                    OldId = ID
+                    mbIsNew = False
+
+                    result.Result = IMethodResult.MethodResultStatus.Valid
+
                 End If
-                OldId = ID
-                mbIsNew = False
-
-                result.Result = IMethodResult.MethodResultStatus.Valid
-
-            End If
             End Using
 
         Catch ex As Exception

@@ -435,10 +435,8 @@ Public Class AppRegistryEdit
                             ' This only drops the local reference. The new form stays reachable
                             ' through Application.Forms.
                             fm = Nothing
-                            Return False
-                        Else
-                            Return False
                         End If
+                        Return False
                     Case IMethodResult.MethodResultStatus.OK
                     Case Else
                         mSysArgs.ShowErr(Me, mr)

@@ -543,10 +543,8 @@ Public Class AppUserEdit
                                 Dim editForm As New AppUserEdit(mSysArgs)
                                 editForm.OpenForm(CInt(Me.Id))
                                 editForm.Text = "Re-opened: " & editForm.Text
-                                Return False
-                            Else
-                                Return False
                             End If
+                            Return False
                         Case Else
                             mSysArgs.ShowErr(Me, methodResult)
                             Return False

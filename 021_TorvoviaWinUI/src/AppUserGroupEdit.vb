@@ -412,10 +412,8 @@ Public Class AppUserGroupEdit
                         f.OpenForm(Id)
                         f.Text = "Re-opened: " & f.Text
                         f = Nothing
-                        Return False
-                    Else
-                        Return False
                     End If
+                    Return False
                 Case IMethodResult.MethodResultStatus.Success
                     ' do nothing
                 Case Else

@@ -37,8 +37,8 @@ Public Class AppUserGroupToObjectSecurityGroupEdit
         Try
             cancel = Not SaveRecord()
         Catch ex As Exception
-           cancel = True
-           mSysArgs.ShowErr(System.Reflection.MethodInfo.GetCurrentMethod().Name, ex)
+            cancel = True
+            mSysArgs.ShowErr(System.Reflection.MethodInfo.GetCurrentMethod().Name, ex)
         End Try
     End Sub
     Private Sub AppUserGroupToObjectSecurityGroupEdit_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load

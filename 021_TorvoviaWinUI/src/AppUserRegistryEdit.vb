@@ -598,10 +598,8 @@ Partial Public Class AppUserRegistryEdit
                                 Dim frmEdit As New AppUserRegistryEdit(mSysArgs)
                                 frmEdit.OpenForm(CInt(Me.Id))
                                 frmEdit.Text = "Re-opened: " & frmEdit.Text
-                                Return False
-                            Case Else
-                                Return False
                         End Select
+                        Return False
                     Case Else
                         Me.mSysArgs.ShowErr(Me, ValidResult)
                         Return False

@@ -358,10 +358,8 @@ Partial Public Class AuditActionEdit
                                 frm.OpenForm(Id)
                                 frm.Text = "Re-opened: " + frm.Text
                                 frm = Nothing
-                                Return False
-                            Case Else
-                                Return False
                         End Select
+                        Return False
                     Case IMethodResult.MethodResultStatus.Success
                     Case Else
                         mSysArgs.ShowErr(Me, res)

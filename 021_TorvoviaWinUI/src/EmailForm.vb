@@ -66,8 +66,8 @@ Public Class EmailForm
                 End If
             End If
 
-            ' The From row stays hidden because the setter only shows it when the value is empty.
-            ' It is shown again only when validation rejects the address.
+            ' The setter shows the From row only when the value is empty, as it is for a user with
+            ' no email address. Otherwise the row stays hidden until validation rejects the address.
             Me.FromEmailAddres = If(Me.mMessage.From Is Nothing, "", Me.mMessage.From.ToString)
             Me.ToEmailAddress = String.Join("; ", Me.mMessage.To.Select(Function(a) a.ToString).ToArray)
             Me.Subject = Me.mMessage.Subject

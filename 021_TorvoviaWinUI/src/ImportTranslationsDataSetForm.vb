@@ -37,11 +37,7 @@ Public Class ImportTranslationsDataSetForm
             End If
         Catch ex As Exception
             ' Exceptions are reported here and the form stays open.
-            If mSysArgs IsNot Nothing Then
-                mSysArgs.ShowErr(Me, ex)
-            Else
-                MessageBoxShowErr(ex.Message)
-            End If
+            mSysArgs.ShowErr(Me, ex)
         End Try
     End Sub
 End Class

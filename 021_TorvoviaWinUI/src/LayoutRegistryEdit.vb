@@ -130,12 +130,12 @@ Public Class LayoutRegistryEdit
     End Sub
 
     Public Sub New(ByVal businessObject As LayoutRegistry)
-        '  opens a fresh new record
+        '  uses the given business object
         Me.New(businessObject, Nothing)
     End Sub
 
     Public Sub New(ByVal businessObject As LayoutRegistry, ByVal listSource As IFormListHelper)
-        '  opens a fresh new record
+        '  uses the given business object
         MyClass.InitializeComponent()
 
         ' The check runs after InitializeComponent, so a Nothing argument still leaves built but
@@ -516,16 +516,14 @@ Public Overrides Function SaveRecord() As Boolean
                         mSysArgs.ShowErr(Me, objResult)
                         Return False
                     Case Interfaces.IMethodResult.MethodResultStatus.Concurrency
-                        ' Choosing OK opens the stored version in a second, non-modal window, and
-                        ' this save then carries on as if it had succeeded. Choosing Cancel keeps
-                        ' this form open with its edits.
+                        ' Choosing OK opens the stored version in a second, non-modal window.
+                        ' Either way this save fails and the form keeps its edits.
                         If MessageBoxShow(objResult.ErrorMessage & vbNewLine & "Re-open this record now?", Text, MessageBoxButtons.OKCancel, MessageBoxIcon.Question) = DialogResult.OK Then
                             Dim frmEdit As New Torvovia.WinUI.LayoutRegistryEdit(mSysArgs)
                             frmEdit.OpenForm(Id)
                             frmEdit.Text = "Re-opened: " & frmEdit.Text
-                        Else
-                            Return False
                         End If
+                        Return False
                     Case Interfaces.IMethodResult.MethodResultStatus.Success
 
                     Case Else

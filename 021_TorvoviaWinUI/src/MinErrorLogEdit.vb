@@ -457,8 +457,8 @@ Public Class MinErrorLogEdit
                     Case Interfaces.IMethodResult.MethodResultStatus.ValidationFailed
                         mSysArgs.ShowErr(Me, Result)
                         Return False
-                    ' On OK the user gets the record in a new form, and this form carries on as if
-                    ' the save succeeded: it is marked existing and the method returns True.
+                    ' On OK the user gets the record in a new form. Either way the save fails and
+                    ' the method returns False.
                     Case Interfaces.IMethodResult.MethodResultStatus.ReOpenRequired
                         Dim ans = MessageBoxShow(Result.ErrorMessage & vbNewLine & _
                             "Re-open this record now?", Text, MessageBoxButtons.OKCancel, MessageBoxIcon.Question)
@@ -466,9 +466,8 @@ Public Class MinErrorLogEdit
                             Dim er As New ErrorLogEdit(mSysArgs)
                             er.OpenForm(Id)
                             er.Text = "Re-opened: " & er.Text
-                        Else
-                            Return False
                         End If
+                        Return False
                     Case Interfaces.IMethodResult.MethodResultStatus.Success
                     Case Else
                         mSysArgs.ShowErr(Me, Result)

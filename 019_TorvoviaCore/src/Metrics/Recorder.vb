@@ -61,7 +61,6 @@ Namespace Metrics
                 ' items. With a threshold of 10, the 11th item triggers the write.
                 If ItemCounter > WriteToDbAfterNRecordings Then
                     SaveMetrics()
-                    ItemsReset()
                 End If
             End If
         End Sub

@@ -15,16 +15,11 @@ Namespace Helpers
             value = value.Trim()
             'replace spaces with the dash
             value = value.Replace(" ", "-").ToLower()
-            'allow for multiple following dash
-            If value.IndexOf("--") > -1 Then
-                ' One Replace pass can leave pairs behind, e.g. "----" becomes "--" and then "-".
-                ' So the loop repeats until none remain.
-                Do While value.IndexOf("--") > -1
-                    value = value.Replace("--", "-")
-                Loop
-            End If
             'remove illegal windows and web characters, you shouldn't need to do that server side just client side
             value = Regex.Replace(value, "[^a-z0-9\-]", "")
+            'allow for multiple following dash, including those the removal above brings together
+            ' One Replace pass can leave pairs behind, e.g. "----" becomes "--" and then "-".
+            ' So the loop repeats until none remain.
             Do While value.IndexOf("--") > -1
                 value = value.Replace("--", "-")
             Loop

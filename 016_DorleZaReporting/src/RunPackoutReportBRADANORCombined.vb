@@ -148,9 +148,8 @@ Partial Public Class RunPackoutReportBRADANORCombined
         ' query returned nothing. The Units and Crates columns are then never added, and the
         ' crates label is blanked below. A failing query is passed on to the caller.
         Dim crates As Integer = -1
-        Try
-            ' With no packout run the id list is empty, and "IN ()" is not valid SQL.
-            If Not packrunIds.Any() Then Exit Try
+        ' With no packout run the id list is empty, and "IN ()" is not valid SQL.
+        If packrunIds.Any() Then
             Dim objDbCommand As DbCommand = db.GetSqlStringCommand(sqlQuery)
             Dim tippedDt As DataTable
             tippedDt = Data.ExecuteDataTable(_sysArgs, Nothing, objDbCommand)
@@ -179,9 +178,7 @@ Partial Public Class RunPackoutReportBRADANORCombined
                 newColumn.DefaultValue = crates
                 _packoutReportDt.Columns.Add(newColumn)
             End If
-        Catch ex As Exception
-            Throw
-        End Try
+        End If
 
         If crates = -1 Then
             lblCrates.Text = ""

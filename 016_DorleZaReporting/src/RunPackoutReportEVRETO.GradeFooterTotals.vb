@@ -45,7 +45,7 @@ Partial Public Class RunPackoutReportEVRETO
 
 		Dim totalOverallTotal As Decimal = totalsRows.Sum(Function(dr) RadExtensions.NzDec(dr, "PackedWeight"))
 
-		' With no rows for this size and handling unit, the labels below are not set and keep
+		' With no rows for this grade, size and handling unit, the labels below are not set and keep
 		' the text from the previous group.
 		If rowsOverall.Count = 0 Then
 			Return
@@ -110,14 +110,12 @@ Partial Public Class RunPackoutReportEVRETO
 		lblPercentOfTotal.Text = String.Format("{0:0.00%}", totalTemp)
 		lblPercentOfGrade.Text = String.Format("{0:0.00%}", gradeTotalTemp)
 
-		Dim rowsTces = dsSnapshot.AsEnumerable().Where(Function(row) row("GradeCode").ToString().Equals(gradeCode) AndAlso row("ProductSizeCode").ToString().Equals(sizeCode) AndAlso row("HandlingUnitCode").ToString().Equals(hU))
-
 		Dim total As Decimal = 0
 		Dim totalWeight As Decimal = 0
 
 		' Fill-by-weight rows have their TCEs worked out from kilograms with the per-packrun
 		' weight from ReportHelper. Other rows use the stored ProductTCEs.
-		For Each dr In rowsTces.GroupBy(Function(x) x("FillByWeight"))
+		For Each dr In rowsOverall.GroupBy(Function(x) x("FillByWeight"))
 			If CBool(dr(0)("FillByWeight")) Then
 				' This value stays in the field, and SetChartData passes whatever it holds to
 				' the subreport.

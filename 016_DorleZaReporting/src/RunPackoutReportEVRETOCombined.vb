@@ -183,9 +183,8 @@ Partial Public Class RunPackoutReportEVRETOCombined
 
         ' A failing query is passed on to the caller instead of leaving out the Units and Crates
         ' columns.
-        Try
-            ' With no supplier produce run the id list is empty, and "IN ()" is not valid SQL.
-            If Not packrunsTipped.Any() Then Exit Try
+        ' With no supplier produce run the id list is empty, and "IN ()" is not valid SQL.
+        If packrunsTipped.Any() Then
             Dim cmd = db.GetSqlStringCommand(packrunsTippedQuery)
             tippedTotals = Data.ExecuteDataTable(_sysArgs, Nothing, cmd)
 
@@ -216,9 +215,7 @@ Partial Public Class RunPackoutReportEVRETOCombined
                 cratesCol.DefaultValue = crates
                 _packoutReportDt.Columns.Add(cratesCol)
             End If
-        Catch ex As Exception
-            Throw
-        End Try
+        End If
 
         If crates = -1 Then
             Me.lblCrates.Text = ""

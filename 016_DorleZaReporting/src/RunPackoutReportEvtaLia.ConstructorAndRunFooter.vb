@@ -78,15 +78,14 @@ Partial Public Class RunPackoutReportEvtaLia
             If _rejectAnalysisReport Is Nothing Then
                 XrPageBreak1.Visible = False
                 XrSubRejectAnalysis.Visible = False
-                tableRowRepackLosses.Visible = False
             Else
                 Dim rejectAnalysis = New RejectAnalysisReport(_sysArgs)
                 rejectAnalysis.DataSource = _rejectAnalysisReport
                 rejectAnalysis.DataMember = ""
                 rejectAnalysis.DataAdapter = Nothing
                 XrSubRejectAnalysis.ReportSource = rejectAnalysis
-                tableRowRepackLosses.Visible = False
             End If
+            tableRowRepackLosses.Visible = False
         Else
             Dim manyPackruns = _packoutReportDt.AsEnumerable.Where(Function(row) _packrunIds.Contains(CInt(row("PackrunId"))))
             ' Each packrun's total is taken once, from its first row, however many rows repeat it.

@@ -149,45 +149,39 @@ Partial Public Class RunPackoutReportFenmeBex
 
         With CType(_sysArgs, SystemArguments).Db
 
-            Try
+            Dim dbCmd = .GetSqlStringCommand(sql)
+            ' Only the first packrun id is queried, even when several runs are loaded. With an
+            ' empty list, the exception is passed on to the caller.
+            .AddInParameter(dbCmd, "PackrunId", DbType.Int32, _packrunIds.First)
+            Dim tippedDt = Torvovia.Core.Data.ExecuteDataTable(_sysArgs, Nothing, dbCmd)
+            If tippedDt.Rows.Count > 0 Then
 
-                Dim dbCmd = .GetSqlStringCommand(sql)
-                ' Only the first packrun id is queried, even when several runs are loaded. With an
-                ' empty list, the exception is passed on to the caller.
-                .AddInParameter(dbCmd, "PackrunId", DbType.Int32, _packrunIds.First)
-                Dim tippedDt = Torvovia.Core.Data.ExecuteDataTable(_sysArgs, Nothing, dbCmd)
-                If tippedDt.Rows.Count > 0 Then
+                Dim tippedWeight As Integer
+                Try
+                    ' SUM over no matching rows gives DBNull, which CInt rejects, so the count
+                    ' falls back to 0.
+                    tippedWeight = CInt(tippedDt.Rows(0)("Units"))
+                Catch ex As Exception
+                    tippedWeight = 0
+                End Try
+                Dim newColumn As New DataColumn("Units")
+                newColumn.DataType = GetType(Integer)
+                newColumn.DefaultValue = tippedWeight
+                _packoutReportDt.Columns.Add(newColumn)
 
-                    Dim tippedWeight As Integer
-                    Try
-                        ' SUM over no matching rows gives DBNull, which CInt rejects, so the count
-                        ' falls back to 0.
-                        tippedWeight = CInt(tippedDt.Rows(0)("Units"))
-                    Catch ex As Exception
-                        tippedWeight = 0
-                    End Try
-                    Dim newColumn As New DataColumn("Units")
-                    newColumn.DataType = GetType(Integer)
-                    newColumn.DefaultValue = tippedWeight
-                    _packoutReportDt.Columns.Add(newColumn)
+                'Put crates in here
+                Dim crates As Integer = 0
+                Try
+                    crates = CInt(tippedDt.Rows(0)("Crates"))
+                Catch ex As Exception
+                    crates = 0
+                End Try
+                Dim newColumnA As New DataColumn("Crates")
+                newColumnA.DataType = GetType(Integer)
+                newColumnA.DefaultValue = crates
+                _packoutReportDt.Columns.Add(newColumnA)
 
-                    'Put crates in here
-                    Dim crates As Integer = 0
-                    Try
-                        crates = CInt(tippedDt.Rows(0)("Crates"))
-                    Catch ex As Exception
-                        crates = 0
-                    End Try
-                    Dim newColumnA As New DataColumn("Crates")
-                    newColumnA.DataType = GetType(Integer)
-                    newColumnA.DefaultValue = crates
-                    _packoutReportDt.Columns.Add(newColumnA)
-
-                End If
-
-            Catch ex As Exception
-                Throw
-            End Try
+            End If
 
         End With
 

@@ -33,16 +33,9 @@ Partial Public Class PrintingService
 #End Region
 
     Public Function LoadPackjobPackCount(packjobId As Integer) As Integer Implements IPrintingService.LoadPackJobPackCount
-        Dim result As Integer
-        Try
-            ' Packs are counted as at the current time.
-            result = New Pack(MainSysArgs).RecordCountByPackJobId(packjobId, Now())
-        Catch ex As Exception
-            ' Any failure is passed on to the caller, so it cannot be mistaken for a pack job
-            ' with no packs.
-            Throw
-        End Try
-        Return result
+        ' Packs are counted as at the current time. Any failure is passed on to the caller, so it
+        ' cannot be mistaken for a pack job with no packs.
+        Return New Pack(MainSysArgs).RecordCountByPackJobId(packjobId, Now())
     End Function
     Public Function FilterDataTableByIdentifyingTagIds(dtToFilter As DataTable, identifyingTagIds As List(Of Integer)) As DataTable Implements IPrintingService.FilterDataTableByIdentifyingTagIds
         Dim identifyingTag As IdentifyingTag = New IdentifyingTag(MainSysArgs)

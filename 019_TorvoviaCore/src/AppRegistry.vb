@@ -1296,14 +1296,8 @@ Public Class AppRegistry
                 ' Nothing names become "", so both parameters always carry a value.
                 MyDb.AddInParameter(myDbCommand, "BranchName", DbType.String, If(BranchName, String.Empty))
                 MyDb.AddInParameter(myDbCommand, "KeyName", DbType.String, If(KeyName, String.Empty))
-                Dim scalar As Object
-                If MyDbTransaction Is Nothing Then
-                    scalar = MyDb.ExecuteScalar(myDbCommand)
-                Else
-                    scalar = MyDb.ExecuteScalar(myDbCommand, MyDbTransaction)
-                End If
-                If scalar Is Nothing OrElse IsDBNull(scalar) Then Return DefaultValue
-                Return CInt(scalar)
+                ' A missing row or a NULL value gives DefaultValue.
+                Return Data.ExecuteScalar(Of Integer)(MyDb, MyDbTransaction, myDbCommand, DefaultValue)
             End Using
         Catch
             Return DefaultValue
@@ -2428,28 +2422,24 @@ Public Class AppRegistry
     Public Shared Sub Image2Byte(ByRef NewImage As Image, ByRef ByteArr() As Byte)
         ' Converts an Image to an Ole Byte string
         '==========
-        Try
-            ' Set before anything else, so a Nothing image leaves the one-byte array {0}.
-            ReDim ByteArr(0)
-            If Not NewImage Is Nothing Then
+        ' Set before anything else, so a Nothing image leaves the one-byte array {0}. A failure
+        ' while saving is passed on to the caller.
+        ReDim ByteArr(0)
+        If Not NewImage Is Nothing Then
 
-                ' PNG keeps transparency, unlike the JPEG used for the company logo text.
-                Dim ms As New MemoryStream()
-                'Save to stream
-                NewImage.Save(ms, Imaging.ImageFormat.Png)
-                ' VB ReDim takes the upper bound, so length - 1 gives exactly ms.Length bytes.
-                ' For example, a 1,200-byte PNG gives ByteArr(1199), which holds 1,200
-                ' elements.
-                ReDim ByteArr(ms.Length - 1)
-                ' Save leaves the position at the end of the stream; rewinding lets Read copy
-                ' from the first byte.
-                ms.Position = 0
-                ms.Read(ByteArr, 0, ms.Length)
-            End If
-
-        Catch ex As Exception
-            Throw
-        End Try
+            ' PNG keeps transparency, unlike the JPEG used for the company logo text.
+            Dim ms As New MemoryStream()
+            'Save to stream
+            NewImage.Save(ms, Imaging.ImageFormat.Png)
+            ' VB ReDim takes the upper bound, so length - 1 gives exactly ms.Length bytes.
+            ' For example, a 1,200-byte PNG gives ByteArr(1199), which holds 1,200
+            ' elements.
+            ReDim ByteArr(ms.Length - 1)
+            ' Save leaves the position at the end of the stream; rewinding lets Read copy
+            ' from the first byte.
+            ms.Position = 0
+            ms.Read(ByteArr, 0, ms.Length)
+        End If
     End Sub
 
     ''' <summary>

@@ -37,37 +37,30 @@ Public Class Compression
             File.Delete(s)
         End If
 
-        Dim fsOut As FileStream = File.Create(s)
-        Dim ZipOutput As ZipOutputStream = New ZipOutputStream(fsOut) 'ZipOutputStream
-        Try
-        ZipOutput.SetLevel(5)
+        ' The zip is closed before fsOut, also when a file cannot be read.
+        Using fsOut As FileStream = File.Create(s), ZipOutput As New ZipOutputStream(fsOut)
+            ZipOutput.SetLevel(5)
 
-        For Each f In filenamesToCompress
-            Dim fn As String = ZipEntry.CleanName(f)
-            ' Each entry keeps only the file name, so folder paths are lost.
-            Dim entry As ZipEntry = New ZipEntry(System.IO.Path.GetFileName(fn))
-            entry.DateTime = DateTime.Now
-            ZipOutput.PutNextEntry(entry)
+            For Each f In filenamesToCompress
+                Dim fn As String = ZipEntry.CleanName(f)
+                ' Each entry keeps only the file name, so folder paths are lost.
+                Dim entry As ZipEntry = New ZipEntry(System.IO.Path.GetFileName(fn))
+                entry.DateTime = DateTime.Now
+                ZipOutput.PutNextEntry(entry)
 
-            ' VB array bounds make this buffer 4097 bytes.
-            Dim buff As Byte() = New Byte(4096) {}
+                ' VB array bounds make this buffer 4097 bytes.
+                Dim buff As Byte() = New Byte(4096) {}
 
-            Using fs As System.IO.FileStream = System.IO.File.OpenRead(f)
-                StreamUtils.Copy(fs, ZipOutput, buff)
-            End Using
+                Using fs As System.IO.FileStream = System.IO.File.OpenRead(f)
+                    StreamUtils.Copy(fs, ZipOutput, buff)
+                End Using
 
-            ZipOutput.CloseEntry()
-        Next
+                ZipOutput.CloseEntry()
+            Next
 
-        ' This is set before Close, so closing the zip also closes fsOut.
-        ZipOutput.IsStreamOwner = True
-        Finally
-            Try
-                ZipOutput.Close()
-            Finally
-                fsOut.Close()
-            End Try
-        End Try
+            ' This is set before Close, so closing the zip also closes fsOut.
+            ZipOutput.IsStreamOwner = True
+        End Using
 
         'zip is left unlocked
 

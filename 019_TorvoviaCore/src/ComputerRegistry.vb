@@ -1089,17 +1089,9 @@ Public Class ComputerRegistry
                 MyDb.AddInParameter(MyDbCommand, "ComputerName", DbType.AnsiString, ComputerName)
                 MyDb.AddInParameter(MyDbCommand, "BranchName", DbType.AnsiString, BranchName)
                 MyDb.AddInParameter(MyDbCommand, "KeyName", DbType.String, KeyName)
-                ' With no transaction, the query runs outside any transaction.
-                Dim result As Object
-                If MyDbTransaction Is Nothing Then
-                    result = MyDb.ExecuteScalar(MyDbCommand)
-                Else
-                    result = MyDb.ExecuteScalar(MyDbCommand, MyDbTransaction)
-                End If
-                If result Is Nothing OrElse IsDBNull(result) Then
-                    Return DefaultValue
-                End If
-                Return CInt(result)
+                ' With no transaction, the query runs outside any transaction. A missing row or a
+                ' NULL value gives DefaultValue.
+                Return Data.ExecuteScalar(Of Integer)(MyDb, MyDbTransaction, MyDbCommand, DefaultValue)
             End Using
         Catch ex As Exception
             Return DefaultValue

@@ -353,16 +353,6 @@ Public Class Encrypt
     End If
     '* initialize the password if not previously
     If Not mbExternalPasswordInitialized Then pvteSetKeys()
-    '* pre-expansion check         OK 20110924
-    '* look for a network-path (.startswith("\\")
-    '* OR look for a local-path containing a ":\"
-    If szBlock.Length > 2 Then
-      If szBlock.StartsWith("\\") And Not _
-        IsNumeric(szBlock.Substring(2, 1)) Then
-      ElseIf Not IsNumeric(szBlock.Substring(0, 1)) And
-        szBlock.Substring(1, 2) = ":\" Then
-      End If
-    End If
     '* perform the decryption
     Try
       '* instantiate encoding object

@@ -32,7 +32,7 @@ Public Class RadDeliveryArguments
             For Each col As DataColumn In datRow.Table.Columns
                 token = "<" & col.ColumnName & ">"
                 If fileNameWithOutExtension.IndexOf(token) > -1 Then
-                    fileNameWithOutExtension = Replace(fileNameWithOutExtension, token, SafeFileNamePart(Convert.ToString(datRow(col))))
+                    fileNameWithOutExtension = Replace(fileNameWithOutExtension, token, Util.ConvertToValidFileName(Convert.ToString(datRow(col)), "_"c))
                 End If
             Next
         End If
@@ -40,12 +40,6 @@ Public Class RadDeliveryArguments
         _FileName = fileNameWithOutExtension & "." & extn
 
     End Sub
-    Private Shared Function SafeFileNamePart(value As String) As String
-        For Each c As Char In IO.Path.GetInvalidFileNameChars()
-            value = value.Replace(c, "_"c)
-        Next
-        Return value
-    End Function
     Public ReadOnly Property FullFileName As String Implements IRadDeliveryArguments.FullFileName
         Get
             ' If FileName is rooted, Path.Combine returns it and ignores DeliveryPath.

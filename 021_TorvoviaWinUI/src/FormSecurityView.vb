@@ -1029,11 +1029,9 @@ Public Class FormSecurityView
                         ' Header nodes carry no tag and cannot hold security, so the cell is
                         ' forced back to False and nothing is stored.
                         e.Node.SetValue(CInt(TreeNodeColumnIndex.Disabled), False)
-                        mTrVwMainUpdating = False
-                        Exit Sub
+                    Else
+                        CellValueChangingUpdateFromNode(e, "Disabled", "Hidden")
                     End If
-
-                    CellValueChangingUpdateFromNode(e, "Disabled", "Hidden")
 
 
                 Case "TreeListColumnHidden"
@@ -1042,10 +1040,9 @@ Public Class FormSecurityView
                         ' Same rule as for Disabled. Here the incoming value is replaced instead
                         ' of setting the cell.
                         e.Value = False
-                        mTrVwMainUpdating = False
-                        Exit Sub
+                    Else
+                        CellValueChangingUpdateFromNode(e, "Hidden", "Disabled")
                     End If
-                    CellValueChangingUpdateFromNode(e, "Hidden", "Disabled")
 
 
             End Select

@@ -236,8 +236,9 @@ Public Class ImportTranslationForm
         For Each c As DataRow In tMessages.Rows
             Dim englishText = NzStr(c.Item(englishFieldName))
             If Not String.IsNullOrEmpty(englishText) Then
-                If dcLookup.ContainsKey(StringToKey(englishText)) Then
-                    c.Item(enumKeyFieldName) = dcLookup.Item(StringToKey(englishText))
+                Dim lookupKey As String = StringToKey(englishText)
+                If dcLookup.ContainsKey(lookupKey) Then
+                    c.Item(enumKeyFieldName) = dcLookup.Item(lookupKey)
                 Else
                     c.Item(enumKeyFieldName) = String.Empty
                 End If

@@ -549,11 +549,8 @@ Public Class InstallRequirementEdit
                             ' This drops only the local reference; the new form stays listed in
                             ' Application.Forms from NewCommon until it is closed.
                             f = Nothing
-                            Return False
-                        Else
-                            ' Do not close the edit screen 
-                            Return False
                         End If
+                        Return False
                     Case IMethodResult.MethodResultStatus.Pass
                         ' All OK no need to do anything extra
                     Case Else

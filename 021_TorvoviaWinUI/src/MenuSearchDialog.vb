@@ -196,22 +196,21 @@ Public Class MenuSearchDialog
         Dim srchStr As String, sTreeNodes As String
 
 
+        srchStr = ""
+        For Each lStr As String In words
+            ' Each word becomes a lookahead, so a node matches only if every word appears, each at
+            ' the start of a word, in any order. For example, "sales month" gives
+            ' "(?=.*\bsales)(?=.*\bmonth)".
+            srchStr += String.Format("(?=.*\b{0})", System.Text.RegularExpressions.Regex.Escape(lStr.ToLower))
+        Next
+
         ' Root nodes are never offered. Every matched node therefore has a parent, whose name is
         ' prefixed in the caption.
         For Each curTreeNode As DevExpress.XtraTreeList.Nodes.TreeListNode In treeList.NodesIterator.All.Where(Function(N) N.Level > 0)
             If curTreeNode.Visible = False Then Continue For
-            srchStr = ""
-            For Each lStr As String In words
-                ' Each word becomes a lookahead, so a node matches only if every word appears,
-                ' each at the start of a word, in any order. For example, "sales month" gives
-                ' "(?=.*\bsales)(?=.*\bmonth)".
-                srchStr += String.Format("(?=.*\b{0})", System.Text.RegularExpressions.Regex.Escape(lStr.ToLower))
-            Next
-            Dim m As System.Text.RegularExpressions.MatchCollection
             sTreeNodes = CStr(curTreeNode.GetValue(treeList.Columns("ReportName")))
-            m = System.Text.RegularExpressions.Regex.Matches(sTreeNodes.ToLower, srchStr)
 
-            If m.Count > 0 Then
+            If System.Text.RegularExpressions.Regex.IsMatch(sTreeNodes.ToLower, srchStr) Then
                 If curTreeNode.Level > 0 Then sTreeNodes = CStr(curTreeNode.ParentNode.GetValue(treeList.Columns("ReportName"))) & ": " & CStr(sTreeNodes)
 
                 ' The tag is the node info that the click handler casts back to

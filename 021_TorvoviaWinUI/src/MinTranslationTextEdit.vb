@@ -473,10 +473,8 @@ Partial Public Class MinTranslationTextEdit
 
                             frmCount.Text = "Re-opened: " & frmCount.Text
                             frmCount = Nothing
-                            Return False
-                        Else
-                            Return False
                         End If
+                        Return False
                     Case IMethodResult.MethodResultStatus.Success
                     Case Else
                         mSysArgs.ShowErr(Me, result)

@@ -490,10 +490,8 @@ Public Class ModuleLicenseEdit
                             frm.OpenForm(CInt(Me.Id))
                             frm.Text = "Re-opened: " & frm.Text
                             frm = Nothing
-                            Return False
-                        Else
-                            Return False
                         End If
+                        Return False
 
                     Case IMethodResult.MethodResultStatus.Failed
                         mSysArgs.ShowErr(Me, methodResult)

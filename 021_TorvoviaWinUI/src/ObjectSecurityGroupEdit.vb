@@ -564,11 +564,8 @@ Public Class ObjectSecurityGroupEdit
                             ' Dropping the local reference does not end the new form, because its
                             ' constructor added it to Application.Forms.
                             objProduct = Nothing
-                            Return False
-                        Else
-                            'Cancel so return to list.
-                            Return False
                         End If
+                        Return False
 
 
                     Case IMethodResult.MethodResultStatus.Success

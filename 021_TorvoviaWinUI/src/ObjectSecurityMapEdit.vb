@@ -613,10 +613,8 @@ Public Class ObjectSecurityMapEdit
               Dim frmAsk As New ObjectSecurityMapEdit(mSysArgs)
               frmAsk.OpenForm(CInt(Me.Id))
               frmAsk.Text = "Re-opened: " & frmAsk.Text
-              Return False
-            Else
-              Return False
             End If
+            Return False
 
           Case IMethodResult.MethodResultStatus.Success
             'No reaction necessary.

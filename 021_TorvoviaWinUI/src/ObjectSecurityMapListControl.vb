@@ -698,8 +698,9 @@ Public Class ObjectSecurityMapListControl : Inherits BaseListControl
                 .OpenForm()
                 ' Without a remembered size the list is centred on this control.
                 If Not .RememberSizeKeyHasValues Then
-                    .Left = Me.PointToScreen(System.Drawing.Point.Empty).X + (Me.Width - .Width) / 2
-                    .Top = Me.PointToScreen(System.Drawing.Point.Empty).Y + (Me.Height - .Height) / 2
+                    Dim screenOrigin As System.Drawing.Point = Me.PointToScreen(System.Drawing.Point.Empty)
+                    .Left = screenOrigin.X + (Me.Width - .Width) / 2
+                    .Top = screenOrigin.Y + (Me.Height - .Height) / 2
                 End If
 
                 With .ObjectSecurityListControl1

@@ -418,10 +418,8 @@ Partial Public Class ReportCriteriaControlEdit
                         ' Dropping this reference does not end the second form: OpenForm shows it
                         ' and its constructor registers it in Application.Forms.
                         newForm = Nothing
-                        Return False
-                    Else
-                        Return False
                     End If
+                    Return False
 
 
                 Case IMethodResult.MethodResultStatus.Success

@@ -509,10 +509,8 @@ Public Class ReportCriteriaControlFilterArgumentEdit
                             Dim newEditForm As New ReportCriteriaControlFilterArgumentEdit(mSysArgs)
                             newEditForm.OpenForm(Id)
                             newEditForm.Text = "Re-opened: " & newEditForm.Text
-                            Return False
-                        Else
-                            Return False
                         End If
+                        Return False
                     ' Success falls through to the common save block with no further checks.
                     Case IMethodResult.MethodResultStatus.ssmrsSuccess
                     Case Else

@@ -684,10 +684,8 @@ Public Class ScheduleLogEdit
                         objNewForm.OpenForm(CInt(Me.Id))
                         objNewForm.Text = "Re-opened: " & objNewForm.Text
                         objNewForm = Nothing
-                        Return False
-                    Else
-                        Return False
                     End If
+                    Return False
 
                 Case IMethodResult.MethodResultStatus.Successful
                     'Continue below

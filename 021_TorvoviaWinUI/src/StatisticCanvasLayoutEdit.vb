@@ -365,10 +365,8 @@ Public Class StatisticCanvasLayoutEdit
                                 .OpenForm(CInt(Id))
                                 .Text = "Re-opened: " & .Text
                             End With
-                            Return False
-                        Else
-                            Return False
                         End If
+                        Return False
 
                     Case IMethodResult.MethodResultStatus.Success 'Save has succeeded
                     Case Else

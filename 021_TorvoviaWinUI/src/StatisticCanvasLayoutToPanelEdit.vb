@@ -483,10 +483,8 @@ Partial Public Class StatisticCanvasLayoutToPanelEdit
                                 .OpenForm(CInt(Id))
                                 .Text = "Re-opened: " & .Text
                             End With
-                            Return False
-                        Else
-                            Return False
                         End If
+                        Return False
                     Case Interfaces.IMethodResult.MethodResultStatus.Passed
                     Case Else
                         mSysArgs.ShowErr(Me, iResult)

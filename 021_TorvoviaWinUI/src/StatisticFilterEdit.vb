@@ -833,10 +833,8 @@ Public Class StatisticFilterEdit
                             Call newBaseEditForm.OpenForm(Me.Id)
                             newBaseEditForm.Text = "Re-opened: " & newBaseEditForm.Text
                             newBaseEditForm = Nothing
-                            Return False
-                        Else
-                            Return False
                         End If
+                        Return False
 
                     Case IMethodResult.MethodResultStatus.ksOK
 

@@ -454,10 +454,8 @@ Public Class SubscriberQueryExampleEdit
                             fNew.OpenForm(CInt(Me.Id))
                             fNew.Text = "Re-opened: " & fNew.Text
                             fNew = Nothing
-                            Return False
-                        Else
-                            Return False
                         End If
+                        Return False
                     Case IMethodResult.MethodResultStatus.Success
                     Case Else
                         mSysArgs.ShowErr(Me, methodResult)

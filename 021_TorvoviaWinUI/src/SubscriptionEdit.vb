@@ -855,10 +855,8 @@ Public Class SubscriptionEdit
               userCtrl.OpenForm(OutputSubscriptionId)
               userCtrl.Text = "Re-opened: " + userCtrl.Text
               userCtrl = Nothing
-              Return False
-            Else
-              Return False
             End If
+            Return False
           Case IMethodResult.MethodResultStatus.Success
           Case Else
             mSysArgs.ShowErr(Me, result)

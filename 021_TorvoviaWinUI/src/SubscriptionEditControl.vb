@@ -505,10 +505,8 @@ Public Class SubscriptionEditControl
 
                             objNewForm.OpenForm(CInt(Me.Id))
                             objNewForm.Text = "Re-opened: " & objNewForm.Text
-                            Return False
-                        Else
-                            Return False
                         End If
+                        Return False
 
                     Case Torvovia.Interfaces.IMethodResult.MethodResultStatus.OK
 

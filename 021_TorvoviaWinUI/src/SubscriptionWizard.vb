@@ -787,10 +787,8 @@ Public Class SubscriptionWizard
                             subscriptionEdit.OpenForm(SubscriptionId)
                             subscriptionEdit.Text = "Re-opened: " & subscriptionEdit.Text
                             subscriptionEdit = Nothing
-                            Return False
-                        Else
-                            Return False
                         End If
+                        Return False
                     Case IMethodResult.MethodResultStatus.Success
 
                     Case Else
@@ -1046,10 +1044,8 @@ Public Class SubscriptionWizard
                             outputSubscriptionEdit.OpenForm(OutputSubscriptionId)
                             outputSubscriptionEdit.Text = "Re-opened: " & outputSubscriptionEdit.Text
                             outputSubscriptionEdit = Nothing
-                            Return False
-                        Else
-                            Return False
                         End If
+                        Return False
                     Case IMethodResult.MethodResultStatus.Success
 
                     Case Else

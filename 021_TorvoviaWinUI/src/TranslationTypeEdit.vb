@@ -440,10 +440,8 @@ Public Class TranslationTypeEdit : Inherits BaseForms.BaseEditForm
                         NewTranslationTypeEdit.Text = "Re-opened: " & NewTranslationTypeEdit.Text
                         'Let NewTranslationTypeEdit Dispose itself, unless you want to do NewTranslationTypeEdit.Dispose() yourself.
                         NewTranslationTypeEdit = Nothing
-                        Return False
-                    Else
-                        Return False
                     End If
+                    Return False
                 Case Interfaces.IMethodResult.MethodResultStatus.Success
                     'all is good - continue with save
                 Case Else

@@ -250,6 +250,14 @@ Public Class BaseDapperEditForm
    End Sub
 
    ''' <summary>
+   ''' True when save security is enforced, the user is not an admin, and the Save button is hidden
+   ''' or disabled.
+   ''' </summary>
+   Private Function SaveBlockedBySecurity() As Boolean
+      Return CoreRegistry.AppReg.EnforceSecurityOnSavingEditForms AndAlso Not mSysArgs.IsAdminUser AndAlso Not (btnSave.Visible AndAlso btnSave.Enabled)
+   End Function
+
+   ''' <summary>
    ''' Decides whether the user may leave the current record. Returns True when there is no record,
    ''' in read-only mode, or when nothing is dirty. IsClosing is set while the prompt is open, so a
    ''' second call during that time returns False instead of prompting again.
@@ -264,12 +272,9 @@ Public Class BaseDapperEditForm
          ' When save security is enforced and the user is not an admin, a hidden or disabled Save
          ' button means the changes cannot be saved. The edits are then dropped without a prompt
          ' and the move goes ahead.
-         If CoreRegistry.AppReg.EnforceSecurityOnSavingEditForms AndAlso Not mSysArgs.IsAdminUser Then
-            If btnSave.Visible AndAlso btnSave.Enabled Then
-            Else
-               IsClosing = False
-               Return True
-            End If
+         If SaveBlockedBySecurity() Then
+            IsClosing = False
+            Return True
          End If
 
          dRes = MessageBoxShow("Do you want to save changes?", "Save Changes?", Windows.Forms.MessageBoxButtons.YesNoCancel, Windows.Forms.MessageBoxIcon.Question)
@@ -487,7 +492,7 @@ Public Class BaseDapperEditForm
          ElseIf .KeyCode = Keys.S AndAlso .Modifiers = Keys.Alt Then
             .Handled = True
             If _readOnly Then Exit Sub
-            If CoreRegistry.AppReg.EnforceSecurityOnSavingEditForms AndAlso Not mSysArgs.IsAdminUser AndAlso Not (btnSave.Visible AndAlso btnSave.Enabled) Then Exit Sub
+            If SaveBlockedBySecurity() Then Exit Sub
             ' mSavingRecord is True only while the SaveButtonClicked handlers run, the same as for
             ' the Save button.
             mSavingRecord = True

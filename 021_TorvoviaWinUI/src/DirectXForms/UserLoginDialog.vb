@@ -521,26 +521,26 @@ Public Class UserLoginDialog
 
 
     Private Sub TextEdit1_TextChanged(sender As Object, e As EventArgs) Handles txtUserName.TextChanged
-        Dim textBoxFont As Font = txtUserName.Font
-        Dim oldFont As Font = _userNameFont
-        If String.IsNullOrEmpty(txtUserName.Text) Then
-            _userNameFont = New Font(textBoxFont.FontFamily, textBoxFont.Size, FontStyle.Italic)
-        Else
-            _userNameFont = New Font(textBoxFont.FontFamily, textBoxFont.Size, FontStyle.Regular)
-        End If
-        txtUserName.Font = _userNameFont
-        oldFont?.Dispose()
+        SetEntryFont(txtUserName, _userNameFont)
     End Sub
 
     Private Sub TextEdit2_TextChanged(sender As Object, e As EventArgs) Handles txtPassword.TextChanged
-        Dim textBoxFont As Font = txtPassword.Font
-        Dim oldFont As Font = _passwordFont
-        If String.IsNullOrEmpty(txtPassword.Text) Then
-            _passwordFont = New Font(textBoxFont.FontFamily, textBoxFont.Size, FontStyle.Italic)
+        SetEntryFont(txtPassword, _passwordFont)
+    End Sub
+
+    ''' <summary>
+    ''' Italic while the box is empty, regular once it holds text. ownFont is the font this dialog
+    ''' last gave the box; it is disposed once the box holds the new one.
+    ''' </summary>
+    Private Shared Sub SetEntryFont(box As DevExpress.XtraEditors.TextEdit, ByRef ownFont As Font)
+        Dim textBoxFont As Font = box.Font
+        Dim oldFont As Font = ownFont
+        If String.IsNullOrEmpty(box.Text) Then
+            ownFont = New Font(textBoxFont.FontFamily, textBoxFont.Size, FontStyle.Italic)
         Else
-            _passwordFont = New Font(textBoxFont.FontFamily, textBoxFont.Size, FontStyle.Regular)
+            ownFont = New Font(textBoxFont.FontFamily, textBoxFont.Size, FontStyle.Regular)
         End If
-        txtPassword.Font = _passwordFont
+        box.Font = ownFont
         oldFont?.Dispose()
     End Sub
 

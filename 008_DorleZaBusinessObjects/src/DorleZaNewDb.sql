@@ -5071,7 +5071,7 @@ GO
 INSERT INTO [dbo].[UnitOfMeasure] ([UnitOfMeasureId], [UnitOfMeasureCode], [UnitOfMeasureDescription]) VALUES
   (1, 'Kgs', 'Kgs'), (2, 'Unit', 'Unit'), (3, 'Bin', 'Bin'), (4, 'Tonnes', 'Tonnes');
 GO
--- issue 24, MyobAdvanceExport (010): the sales invoice lines (TypeId 1) that the accounting export reads back by Id.
+-- MyobAdvanceExport (010): the sales invoice lines (TypeId 1) that the accounting export reads back by Id.
 -- The invoice number is the despatch's reference (as the sales invoice report prints it); account and sub-account are
 -- the product's accounting branch and sub-branch, as the purchase order group rows take theirs.
 CREATE VIEW [dbo].[vw_InvoiceLinesExport] AS
@@ -5100,7 +5100,7 @@ FROM [dbo].[SalesInvoiceLine] sil
   LEFT JOIN [dbo].[GSTRate] g ON g.[StartDate] <= si.[SalesInvoiceDate] AND g.[EndDate] >= si.[SalesInvoiceDate]
 WHERE sil.[DeletedDate] = '20991231' AND si.[DeletedDate] = '20991231';
 GO
--- issue 24, BusinessCentralExport's sales invoices (010 BcSalesInvoice): the invoice headers it groups (one row per
+-- BusinessCentralExport's sales invoices (010 BcSalesInvoice): the invoice headers it groups (one row per
 -- sales invoice line, filtered on UnitPrice) and the lines it sends. No table ties a sales invoice line to a
 -- sub-variety, so SubVarietyCode is NULL (the export then sends an empty PRODUCT dimension).
 CREATE VIEW [dbo].[vw_InvoiceLinesSales] AS
@@ -5132,7 +5132,7 @@ FROM [dbo].[SalesInvoiceLine] sil
   LEFT JOIN [dbo].[UnitOfMeasure] u ON u.[UnitOfMeasureId] = p.[DefaultUnitOfMeasureId]
 WHERE sil.[DeletedDate] = '20991231';
 GO
--- issue 20 / 014 profit and loss (ProfitAndLossProcessQueueHelper, its payment account costs step:
+-- 014 profit and loss (ProfitAndLossProcessQueueHelper, its payment account costs step:
 -- PaymentAccountCostCalculator reads what each payment account sold): the despatch product summaries with their
 -- product, despatch, order, customer and planting; sold kg and units are the summary's Weight and Quantity, TCEs its
 -- Quantity at the product's TCE.
@@ -5160,7 +5160,7 @@ FROM [dbo].[OrderLine] INNER JOIN [dbo].[Product] ON OrderLine.ProductID = Produ
   INNER JOIN [dbo].[DespatchPallet] ON DespatchPallet.DespatchId = OrderLine.DespatchId
   INNER JOIN [dbo].[PalletLine] ON PalletLine.PalletId = DespatchPallet.PalletId AND PalletLine.ProductId = OrderLine.ProductID;
 GO
--- issue 24 / B2Be EDI upload (010 B2beEdiExport.ExportEdiFile reads vw_B2beEdiExport): a row per order line of a despatch
+-- B2Be EDI upload (010 B2beEdiExport.ExportEdiFile reads vw_B2beEdiExport): a row per order line of a despatch
 -- and address of the despatching facility's entity (EntityAddressId, the vendor address the export picks by type);
 -- the vendor is the source facility, the customer the order's customer at the despatch's delivery address.
 CREATE VIEW [dbo].[vw_B2beEdiExport] AS
@@ -5188,11 +5188,11 @@ FROM [dbo].[Despatch] d
   LEFT JOIN [dbo].[OrderUnitType] u ON u.OrderUnitTypeID = ol.OrderUnitTypeID
   LEFT JOIN [dbo].[GSTRate] g ON d.DespatchDate BETWEEN g.StartDate AND g.EndDate;
 GO
--- issue 20 / 016 documents (ReportHelper's consignment note and delivery docket, through
+-- 016 documents (ReportHelper's consignment note and delivery docket, through
 -- ReportDataFactory.GetDeliveryDocketDataSource, which sums and groups it): one row a despatched pack, with its
 -- pallet, product, order, customer, delivery address, source facility and grower; Quantity 1, Kgs, net and payload
 -- weight the pack's weight (the data source adds the pallet's tare); figures no table holds (price per kg, gross
--- weight, days to destination, class, tiered product) NULL. Issue 36: also the columns of the export consignment note
+-- weight, days to destination, class, tiered product) NULL. Also the columns of the export consignment note
 -- (GetExportDeliveryDocketDataSource, e.g. EmailExportConsignmentNote): alternate pallet number, pack date, departure,
 -- vessel, container type, port and growing method codes.
 CREATE VIEW [dbo].[vw_DeliveryDocket] AS
@@ -5266,7 +5266,7 @@ FROM [dbo].[DespatchPack] AS DPK INNER JOIN [dbo].[Despatch] AS D ON DPK.Despatc
   LEFT OUTER JOIN [dbo].[ContainerType] AS CT ON D.ContainerTypeId = CT.ContainerTypeId
   LEFT OUTER JOIN [dbo].[GrowingMethod] AS GM ON PR.GrowingMethodId = GM.GrowingMethodId
 GO
--- issue 20 / 016 documents (ReportHelper's sales invoice for a despatch not yet exported): one row an order line
+-- 016 documents (ReportHelper's sales invoice for a despatch not yet exported): one row an order line
 -- despatched, with its despatch, order, customer, delivery address and source facility; the line's quantity, price
 -- and amount; the pallet count the despatch's pallet spaces.
 CREATE VIEW [dbo].[vw_DespatchInvoicePacks] AS
@@ -5314,8 +5314,8 @@ FROM dbo.PaymentInvoiceLine pil
   LEFT JOIN dbo.PaymentPool pp ON pp.PaymentPoolId = pi.PaymentPoolId
   LEFT JOIN dbo.OnlineBankingCode obc ON obc.OnlineBankingCodeId = pp.OnlineBankingCodeId;
 GO
--- issue 19 / pallet enquiry (the data service's GetPalletDetail: vw_PalletPacks.GetPalletLinesDataSource, Pallet.GetPalletPacks)
--- and issue 18 / palletising (GetScannedPallet; 017's pallet cards): a pallet's packs
+-- pallet enquiry (the data service's GetPalletDetail: vw_PalletPacks.GetPalletLinesDataSource, Pallet.GetPalletPacks)
+-- and palletising (GetScannedPallet; 017's pallet cards): a pallet's packs
 CREATE VIEW [dbo].[vw_PalletPacks] AS
 SELECT Pack.PackID, Pack.PackNumber, Pack.PackedOnDate, Pack.BestBeforeDate, Product.ProductCode AS Product, Pack.PalletID,
   Produce.ProduceImage, ProductSize.ProductSizeCode, HandlingUnit.HandlingUnitCode, Product.InwardsProduct, Pack.Weight,
@@ -5344,7 +5344,7 @@ FROM [dbo].[Pack]
   LEFT JOIN [dbo].[Marketer] ON Supplier.MarketerId = Marketer.MarketerId
   LEFT JOIN [dbo].[PackrunQCLot] ON Pack.PackrunQcLotId = PackrunQCLot.PackrunQCLotId;
 GO
--- issue 19 / truck loads (the data service's GetTruckLoadsForCompany and CreateNewTruckLoad): truck loads with their driver and transport company
+-- truck loads (the data service's GetTruckLoadsForCompany and CreateNewTruckLoad): truck loads with their driver and transport company
 CREATE VIEW [dbo].[vw_TruckLoadDrivers] AS
 SELECT TruckLoad.TruckLoadNumber, Driver.DriverName, TruckLoad.TruckLoadDate, TruckLoad.TransportCompanyId, TruckLoad.TruckLoadId,
   TransportCompany.TransportCompanyDescription, TruckLoad.DriverId, TruckLoad.FacilityId
@@ -5352,7 +5352,7 @@ FROM [dbo].[TruckLoad]
   LEFT JOIN [dbo].[Driver] ON TruckLoad.DriverId = Driver.DriverId
   LEFT JOIN [dbo].[TransportCompany] ON TruckLoad.TransportCompanyId = TransportCompany.TransportCompanyId;
 GO
--- issue 19 / despatch (the data service's GetDespatches): despatches with their order, customer and facilities
+-- despatch (the data service's GetDespatches): despatches with their order, customer and facilities
 CREATE VIEW [dbo].[vw_DespatchList] AS
 SELECT Despatch.DespatchID, Despatch.DespatchRef, Despatch.DespatchDate, Customer.CustomerDescription AS Customer,
   Facility.FacilityDescription AS Facility, SourceFacility.FacilityDescription AS SourceFacility, Despatch.OrderID, [Order].OrderNumber,
@@ -5366,7 +5366,7 @@ FROM [dbo].[Despatch]
   LEFT JOIN [dbo].[Facility] AS SourceFacility ON Despatch.SourceFacilityId = SourceFacility.FacilityId
   LEFT JOIN [dbo].[EntityAddress] ON Despatch.EntityAddressID = EntityAddress.EntityAddressId;
 GO
--- issue 19 / pallet enquiry (the data service's GetPalletDetail: TransHeader.GetTransHeaderListForOriginalPalletEnquiry and GetTransHeaderListForOutwards): the transactions of pallets and of packs
+-- pallet enquiry (the data service's GetPalletDetail: TransHeader.GetTransHeaderListForOriginalPalletEnquiry and GetTransHeaderListForOutwards): the transactions of pallets and of packs
 CREATE VIEW [dbo].[vw_TransactionHeadersOutwards] AS
 SELECT TransType.TransTypeCode, NULL AS PackID, TransPallet.PalletID, TransHeader.Reference, TransHeader.ComputerName, TransHeader.SoftwareVersion,
   AppUser.AppUserName, TransHeader.TransactionDate, TransHeader.TransHeaderId, TransHeader.TransTypeId, NULL AS PlantingID, NULL AS PackrunID,
@@ -5387,7 +5387,7 @@ FROM [dbo].[TransHeader]
   LEFT JOIN [dbo].[TransType] ON TransHeader.TransTypeId = TransType.TransTypeId
   LEFT JOIN [Core].[AppUser] ON TransHeader.AppUserId = AppUser.AppUserId;
 GO
--- issue 19 / pallet enquiry (the data service's GetPalletDetail: PalletToPalletIndicator.GetPalletIndicatorsForPallet): the indicators set on pallets
+-- pallet enquiry (the data service's GetPalletDetail: PalletToPalletIndicator.GetPalletIndicatorsForPallet): the indicators set on pallets
 CREATE VIEW [dbo].[vw_PalletIndicators] AS
 SELECT Pallet.PalletId, Pallet.PalletNumber, PalletIndicator.PalletIndicatorId, PalletIndicator.PalletIndicatorCode, PalletIndicator.PalletIndicatorDescription,
   PalletIndicatorType.PalletIndicatorTypeId, PalletIndicatorType.PalletIndicatorTypeCode, PalletIndicatorType.PalletIndicatorTypeDescription,
@@ -5409,7 +5409,7 @@ FROM [dbo].[PalletToPalletIndicator]
   LEFT JOIN [dbo].[LocationRoom] ON Pallet.LocationRoomId = LocationRoom.LocationRoomId
   LEFT JOIN [dbo].[LocationRow] ON Pallet.LocationRowId = LocationRow.LocationRowId;
 GO
--- issue 19 / pallet enquiry (the data service's GetPalletDetail and FM_GetTransactionDetailsForEnquiry: TransHeader.GetOutwardsTransDetailsDatasource for a pallet's creation and despatch): the pallets of a transaction with their despatch and order
+-- pallet enquiry (the data service's GetPalletDetail and FM_GetTransactionDetailsForEnquiry: TransHeader.GetOutwardsTransDetailsDatasource for a pallet's creation and despatch): the pallets of a transaction with their despatch and order
 CREATE VIEW [dbo].[vw_OutwardsTransPalletCreation] AS
 SELECT TransPallet.TransHeaderID AS TransHeaderId, TransPallet.PalletID, TransPallet.PalletNumber, PalletStatus.PalletStatusDescription,
   PalletType.PalletTypeDescription, Despatch.DespatchRef, Despatch.ConsignmentNo, Despatch.Driver, Despatch.Truck, [Order].OrderNumber,
@@ -5430,7 +5430,7 @@ FROM [dbo].[TransPallet]
   LEFT JOIN [dbo].[PalletIndicator] ON TransPallet.PalletIndicatorId = PalletIndicator.PalletIndicatorId
   LEFT JOIN [dbo].[PalletIndicatorType] ON PalletIndicator.PalletIndicatorTypeId = PalletIndicatorType.PalletIndicatorTypeId;
 GO
--- issue 19 / pack enquiry (the data service's FM_GetTransactionDetailsForPackEnquiry: TransHeader.GetOutwardsTransDetailsDatasource for a pack's own transactions): the packs of a transaction
+-- pack enquiry (the data service's FM_GetTransactionDetailsForPackEnquiry: TransHeader.GetOutwardsTransDetailsDatasource for a pack's own transactions): the packs of a transaction
 CREATE VIEW [dbo].[vw_OutwardsTransPack] AS
 SELECT TransPack.TransHeaderID AS TransHeaderId, TransPack.PackID, TransPack.PackNumber, Product.ProductCode, Product.ProductDescription,
   Packrun.PackrunCode, Pallet.PalletNumber, PackStatus.PackStatusDescription, PackType.PackTypeDescription, TransPack.WriteOffValue,
@@ -5449,7 +5449,7 @@ FROM [dbo].[TransPack]
   LEFT JOIN [dbo].[Planting] ON TransPack.PlantingID = Planting.PlantingId
   LEFT JOIN [dbo].[Batch] ON TransPack.BatchId = Batch.BatchId;
 GO
--- issue 19 / despatch (the data service's FetchDespatchOrderlineAndAllocatedData, and GetDespatchDetails when allocated pallets are
+-- despatch (the data service's FetchDespatchOrderlineAndAllocatedData, and GetDespatchDetails when allocated pallets are
 -- in use: Despatch.GetAllocatedPalletsData): one row a pack allocated to a despatch, with its pallet, product, grower and the order
 -- line it is allocated to. Pallet, Pack and PalletProduct are the pallet's number, the pack's number and the pallet's product;
 -- Location is the pallet's room and row codes; Despatched is whether the pack is on the despatch (a DespatchPack row); the new
@@ -5484,7 +5484,7 @@ FROM [dbo].[DespatchAllocatePack]
   LEFT JOIN [dbo].[Supplier] ON SupplierModule.SupplierId = Supplier.SupplierId
   LEFT JOIN [dbo].[DespatchPack] ON DespatchPack.DespatchId = DespatchAllocatePack.DespatchID AND DespatchPack.PackId = DespatchAllocatePack.PackID;
 GO
--- issue 24, AlratraDataExport (010): trays packed per day, grower, product and season. The packer is the packing
+-- AlratraDataExport (010): trays packed per day, grower, product and season. The packer is the packing
 -- facility's, the grower the planting's supplier, the season the one whose dates hold the pack date.
 CREATE VIEW [dbo].[vw_ALRATRADataExport] AS
 SELECT sup.[SupplierCode], gm.[Code] AS [GrowingMethodCode], CAST(p.[PackedOnDate] AS DATE) AS [PackedOnDate],
@@ -5624,7 +5624,7 @@ BEGIN
   EXEC [dbo].[sp_BulkUpdatePalletLines] @PalletIds
 END
 GO
--- issue 19 / coolstore moves (LocationRoom's MovePalletsToNewLocation, the data service's MovePalletsToNewLocation): the
+-- coolstore moves (LocationRoom's MovePalletsToNewLocation, the data service's MovePalletsToNewLocation): the
 -- pallets as they are after the move, and a LocatePallet (37) transaction of the user holding each pallet at its new location.
 CREATE TYPE [dbo].[PalletLocation_TblType] AS TABLE ([PalletId] INT, [PalletNumber] NVARCHAR(MAX), [LocationRoomId] INT,
   [LocationRoomAreaId] INT, [LocationRowId] INT, [LocationColumnId] INT, [LocationHeightId] INT, [PalletStatusId] INT)
@@ -5667,7 +5667,7 @@ BEGIN
   WHERE [PalletId] = @PalletId AND [WrittenOff] = 1
 END
 GO
--- issue 35 / GardeLin dispatch request import (011 DispatchRequestPalletImport: Despatch.GetPalletsOnDespatchIncludingAllocated):
+-- GardeLin dispatch request import (011 DispatchRequestPalletImport: Despatch.GetPalletsOnDespatchIncludingAllocated):
 -- the pallets a despatch holds, despatched (a DespatchPack row) or allocated (a DespatchAllocatePack row), one row a pallet.
 CREATE VIEW [dbo].[vw_PalletsDespatchedAndAllocated] AS
 SELECT DISTINCT p.DespatchID, p.PalletId, Pallet.PalletNumber
@@ -5676,7 +5676,7 @@ FROM (SELECT DespatchPack.DespatchId AS DespatchID, DespatchPack.PalletId FROM [
       WHERE DespatchAllocatePack.DeletedDate > GETDATE()) p
   INNER JOIN [dbo].[Pallet] ON p.PalletId = Pallet.PalletId;
 GO
--- issue 19 / despatch (the data service's GetDespatchDetails, GetDespatchDetailsLoose, DespatchPallet and UndespatchPallet:
+-- despatch (the data service's GetDespatchDetails, GetDespatchDetailsLoose, DespatchPallet and UndespatchPallet:
 -- Despatch.GetPalletDetails): a despatch's packs with their pallet, product, despatched order line, order and grower
 CREATE VIEW [dbo].[vw_DespatchPackPalletSummary] AS
 SELECT DespatchPack.DespatchId, Pallet.PalletNumber AS Pallet, Pack.PackNumber AS Pack, Product.ProductCode AS Product, OrderLine.LineNumber,
@@ -5701,7 +5701,7 @@ FROM [dbo].[DespatchPack]
   LEFT JOIN [dbo].[SupplierModule] ON Planting.SupplierModuleId = SupplierModule.SupplierModuleId
   LEFT JOIN [dbo].[Supplier] ON SupplierModule.SupplierId = Supplier.SupplierId;
 GO
--- issue 20 / payroll export (010 PayrollExportFactory, MontageExport): a picker's field packs (buckets), one row a pack with
+-- payroll export (010 PayrollExportFactory, MontageExport): a picker's field packs (buckets), one row a pack with
 -- its picker (payroll code, picker group), pick rate (its payroll code), field pack quality (its export code, the bad
 -- bucket flag), the planting's orchard and variety; ScanTime is when the pack was recorded.
 CREATE VIEW [dbo].[vw_MontagePayrollExport] AS
@@ -5717,7 +5717,7 @@ FROM [dbo].[Pack] pk
   LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = pl.[SupplierModuleId]
   LEFT JOIN [dbo].[Variety] v ON v.[VarietyId] = pl.[VarietyId];
 GO
--- issue 20 / payroll export (010 PayrollExportFactory, ZambionExport): a picker's field packs, one row a pack: the staff
+-- payroll export (010 PayrollExportFactory, ZambionExport): a picker's field packs, one row a pack: the staff
 -- number is the picker's payroll code, the payment name the pick rate's payroll code, the grower the planting's supplier.
 -- No table holds an account code, pay slip text or a pay rate for a pick rate: NULL (a NULL Rate fails the export's Amount).
 CREATE VIEW [dbo].[vw_ZambionPayrollExport] AS
@@ -5733,7 +5733,7 @@ FROM [dbo].[Pack] pk
   LEFT JOIN [dbo].[SupplierModule] sm ON sm.[SupplierModuleId] = pl.[SupplierModuleId]
   LEFT JOIN [dbo].[Supplier] s ON s.[SupplierId] = sm.[SupplierId];
 GO
--- issue 20 / despatch EDI export (010 DespatchEdiExportFactory, SmartFreshEdiExport): a despatch's packs, one row a pallet,
+-- despatch EDI export (010 DespatchEdiExportFactory, SmartFreshEdiExport): a despatch's packs, one row a pallet,
 -- product and packrun with the count of its packs; ship to is the order's customer, the grower the planting's supplier.
 -- No table holds a lid type, packing treatment or country clearance: NULL.
 CREATE VIEW [dbo].[vw_SfEdiExport] AS
@@ -5762,7 +5762,7 @@ FROM [dbo].[DespatchPack] dp
 GROUP BY d.[DespatchID], c.[CustomerCode], d.[DespatchRef], d.[EstimatedArrivalDate], prn.[PackrunCode], s.[SupplierCode],
   pa.[PalletNumber], pt.[PackTypeCode], ps.[ProductSizeCode], cpd.[CustomerProductNumber], v.[VarietyCode], d.[DespatchDate];
 GO
--- issue 20 / accounting export (010 IAccountingExport, XeroExport): the lines of payment invoices (buyer-created tax
+-- accounting export (010 IAccountingExport, XeroExport): the lines of payment invoices (buyer-created tax
 -- invoices, TypeId 5) by the invoice's Id: its invoice lines as sales (IsSale 1, the rate the unit price) and its cost lines
 -- as costs (IsSale 0, with their cost type's accounting description, code, tax type and charge method); the contact is the
 -- grower's entity. Invoice lines carry no accounting fields (the export takes the sales account from the settings): NULL.
@@ -5795,7 +5795,7 @@ FROM [dbo].[PaymentInvoiceCostLine] pcl
   LEFT JOIN [dbo].[CostType] ct ON ct.[CostTypeId] = pcl.[CostTypeId]
 WHERE pcl.[DeletedDate] = '20991231';
 GO
--- issue 20 / packout report (016 CombinedPackoutReportFactory, RunPackoutReportBRADANORCombined): what a packrun packed, one
+-- packout report (016 CombinedPackoutReportFactory, RunPackoutReportBRADANORCombined): what a packrun packed, one
 -- row a packrun and product with its packs' count, weight and TCEs and the run's totals; grade, size, handling unit,
 -- product group, variety and produce of the product; batch, planting, orchard, grower and season of the packrun.
 -- No table holds a packout figure or a grower's mailing address lines: NULL.
@@ -5850,7 +5850,7 @@ GROUP BY prn.[PackrunId], prn.[StartDateTime], prn.[EndDateTime], t.[TotalPacked
   g.[ReportingCode], p.[HandlingUnitId], s.[SupplierId], prn.[PackoutReportComments], ht.[HandlingUnitTypeCode],
   ht.[HandlingUnitTypeDescription];
 GO
--- issue 20 / packout report (016 CombinedPackoutReportFactory, the reports' tipped totals; Packrun.GetTippedProductData): the
+-- packout report (016 CombinedPackoutReportFactory, the reports' tipped totals; Packrun.GetTippedProductData): the
 -- pallets tipped into a packrun, one row a packrun and product with the count of pallets (Units), their packs and the
 -- packs' weight; Bins counts the pallets of a bin pallet type, Crates the packs on pallets of another type.
 CREATE VIEW [dbo].[vw_RunPackoutTipped] AS
@@ -5871,7 +5871,7 @@ FROM [dbo].[Pallet] pa
 GROUP BY prn.[PackrunId], prn.[StartDateTime], prn.[EndDateTime], f.[FacilityCode], f.[FacilityDescription], prt.[PackrunTypeDescription],
   pd.[RequiresInwardsWeights], p.[ProductCode], p.[ProductDescription], h.[HandlingUnitDescription];
 GO
--- issue 20 / packout report (016 CombinedPackoutReportFactory: PackoutBinSummary, the bin summary under the report): the
+-- packout report (016 CombinedPackoutReportFactory: PackoutBinSummary, the bin summary under the report): the
 -- pallets tipped into a packrun, one row a pallet with its product, its packs' count and weight, bins and crates as in
 -- vw_RunPackoutTipped, and its inwards receipt ('N/A' without one, as the summary reads it).
 CREATE VIEW [dbo].[vw_RunPackoutTippedByPallet] AS
@@ -5896,7 +5896,7 @@ GROUP BY prn.[PackrunId], prn.[StartDateTime], prn.[EndDateTime], f.[FacilityCod
   pd.[RequiresInwardsWeights], plt.[IsBinPalletType], p.[ProductCode], p.[ProductDescription], pa.[PalletId], pa.[PalletNumber],
   ps.[ProductSizeDescription], h.[HandlingUnitDescription], ir.[InwardsReceiptNumber], ir.[ExternalLoadNumber], p.[ProduceId];
 GO
--- issue 24, GardeLin stock on hand export (010 SohWebApiExport.ExportSohData reads vw_StockOnHandWebApiData, and 008
+-- GardeLin stock on hand export (010 SohWebApiExport.ExportSohData reads vw_StockOnHandWebApiData, and 008
 -- PalletIndicator.FetchListBySohPallets joins it): a row per pack (Quantity 1) on an in-store pallet (status 1), with
 -- its product, planting, grower (the planting's supplier), the packer of the pack's facility and the pallet's despatch.
 -- AvailableMarkets is the comma list of the codes of the markets that no PalletMarket row ties the pallet to, as
@@ -5925,7 +5925,7 @@ FROM [dbo].[Pallet] pa
   LEFT JOIN [dbo].[DespatchPallet] dp ON dp.[PalletId] = pa.[PalletId] AND dp.[DeletedDate] = '20991231'
 WHERE pa.[DeletedDate] = '20991231' AND pa.[PalletStatusId] = 1;
 GO
--- issue 24, GardeLin stock on hand export (006 OriginalPalletDataHelper.InitCache, for SohWebApiExport's pallet lines):
+-- GardeLin stock on hand export (006 OriginalPalletDataHelper.InitCache, for SohWebApiExport's pallet lines):
 -- the packs of a pallet made from another (Pallet.SourcePalletId), counted per source pallet, product, planting,
 -- harvest and pack date.
 CREATE VIEW [dbo].[vw_OriginalPalletData] AS
@@ -5936,7 +5936,7 @@ FROM [dbo].[Pallet] pa
   INNER JOIN [dbo].[Pack] pk ON pk.[PalletID] = pa.[PalletId] AND pk.[DeletedDate] = '20991231'
 GROUP BY pa.[PalletId], pa.[PalletNumber], src.[PalletNumber], pk.[ProductID], pk.[PlantingID], pk.[HarvestDate], pk.[PackedOnDate];
 GO
--- issue 24, GardeLin dispatch export (010 DispatchWebApiExport.ExportDispatchData reads vw_DespatchWebApiData for a
+-- GardeLin dispatch export (010 DispatchWebApiExport.ExportDispatchData reads vw_DespatchWebApiData for a
 -- sale): a row per pallet line, the despatched packs (DespatchPack) of a pallet, order line, batch, packrun, product, planting,
 -- harvest, pack and best-before date and packing facility, counted (Quantity) and weighed (Weight) as 010's PalletLineDataFetch
 -- counts them, with its despatch, order, customer, delivery address,
@@ -6003,7 +6003,7 @@ FROM (SELECT dpk.[DespatchId], dpk.[PalletId], dpk.[DispatchedOrderLineId], p.[B
   LEFT JOIN [dbo].[Facility] pf ON pf.[FacilityId] = pk.[FacilityId]
   LEFT JOIN [dbo].[Packer] pkr ON pkr.[PackerId] = pf.[PackerId];
 GO
--- issue 24, GardeLin pack summary export (010 PackSummaryWebApiExport through PackSummaryWebApiExportDataFetch reads
+-- GardeLin pack summary export (010 PackSummaryWebApiExport through PackSummaryWebApiExportDataFetch reads
 -- vw_GardeLinPackrunSummaryData): a packrun's summary per product (PackrunSummary) with its packrun, type, packing
 -- attribute, planting, grower and the packer of the packrun's facility; pack, harvest and expiry dates are those of the
 -- packrun's pack job of the product (PackJob's PackedOnDate, HarvestDate, BestBeforeDate); the season the planting's.
@@ -6027,7 +6027,7 @@ FROM [dbo].[PackrunSummary] ps
   LEFT JOIN [dbo].[Packer] pkr ON pkr.[PackerId] = f.[PackerId]
 WHERE ps.[DeletedDate] = '20991231';
 GO
--- issue 24, GardeLin pack summary export (PackSummaryWebApiExportDataFetch.GetMarketExclusions reads
+-- GardeLin pack summary export (PackSummaryWebApiExportDataFetch.GetMarketExclusions reads
 -- vw_GardeLinPackrunSummaryMarketData): the markets set on a packrun's QC lots (PackrunQCLotMarket). No table holds
 -- an export flag for them, so ExportedToGardeLin is NULL.
 CREATE VIEW [dbo].[vw_GardeLinPackrunSummaryMarketData] AS
@@ -6038,7 +6038,7 @@ FROM [dbo].[PackrunQCLotMarket] lm
   INNER JOIN [dbo].[Market] mk ON mk.[MarketId] = lm.[MarketId]
 WHERE lm.[DeletedDate] = '20991231';
 GO
--- issue 24, GardeLin pack summary export (PackSummaryWebApiExportDataFetch.GetTippedSummaryData reads
+-- GardeLin pack summary export (PackSummaryWebApiExportDataFetch.GetTippedSummaryData reads
 -- vw_GardeLinTippedPackrunSummaryData): a row per pack (Quantity 1) on a pallet tipped onto a packrun
 -- (Pallet.TippedPackrunId), with the packrun it was packed on (its pack job's) as the source; each run's code, date,
 -- type, planting and grower; the product's grade and brand, the source grower's supplier and marketer.
@@ -6067,7 +6067,7 @@ FROM [dbo].[Pallet] pa
   LEFT JOIN [dbo].[Supplier] srcsup ON srcsup.[SupplierId] = srcsm.[SupplierId]
 WHERE pa.[DeletedDate] = '20991231';
 GO
--- issue 24, GardeLin inventory import (011 WebApiInventoryImporter caches the transfer's products through 008
+-- GardeLin inventory import (011 WebApiInventoryImporter caches the transfer's products through 008
 -- Product.FetchList, which joins vw_ProductPalletTypePackagingMaterials on ProductId): each product's pallet types
 -- (ProductToPalletType) with the type's description, the packaging material set's description and the units per pallet.
 CREATE VIEW [dbo].[vw_ProductPalletTypePackagingMaterials] AS
@@ -6086,7 +6086,7 @@ BEGIN
   RETURN RIGHT('00000000000000000000' + ISNULL(@Value, ''), 20)
 END
 GO
--- issue 18 / FetchPickerStats (the handhelds' picker stats, vw_PickerStats): the packs of each picker at each pick rate on the
+-- FetchPickerStats (the handhelds' picker stats, vw_PickerStats): the packs of each picker at each pick rate on the
 -- pallets of a receipt, counted a receipted date.
 CREATE VIEW [dbo].[vw_PickerStats] AS
 SELECT ir.[ReceiptedDate], pk.[FirstName] + ' ' + pk.[LastName] AS PickerName, COUNT(p.[PackID]) AS PackCount, pk.[PickerId],
@@ -6100,7 +6100,7 @@ FROM [dbo].[Pack] p
 GROUP BY ir.[ReceiptedDate], pk.[FirstName], pk.[LastName], pk.[PickerId], pk.[PickerGroupId], pg.[PickerGroupCode], pk.[PickerCode],
   pr.[PickRateCode];
 GO
--- issue 18 / GetBinsForTipping (BinTippingHelper.GetBinsForTipping, vw_PalletTipList): the packs of each pallet with their
+-- GetBinsForTipping (BinTippingHelper.GetBinsForTipping, vw_PalletTipList): the packs of each pallet with their
 -- pallet's, product's, batch's and grower's fields; IsPalletFairTrade is the pack's flag, which the list replaces with its
 -- pallet's when fair trade is used.
 CREATE VIEW [dbo].[vw_PalletTipList] AS
@@ -6126,17 +6126,17 @@ FROM dbo.Pallet pa
   LEFT JOIN dbo.Supplier s ON s.SupplierId = sm.SupplierId
   LEFT JOIN dbo.InwardsReceipt ir ON ir.InwardsReceiptId = pa.InwardsReceiptId;
 GO
--- issue 19 / truck loads (the data service's GetTruckLoadPallets: TruckLoadPallet.FetchListForGrid joins a pallet's room and
+-- truck loads (the data service's GetTruckLoadPallets: TruckLoadPallet.FetchListForGrid joins a pallet's room and
 -- row and shows 'N/A' for LocationRoomId or LocationRowId -1, the ids of an unlocated pallet, as AddPalletsToTruckLoad leaves it)
 INSERT INTO [dbo].[LocationRoom] ([LocationRoomId], [LocationRoomCode], [LocationRoomDescription]) VALUES (-1, 'N/A', 'N/A');
 INSERT INTO [dbo].[LocationRow] ([LocationRowId], [LocationRowCode]) VALUES (-1, 'N/A');
 GO
--- issue 19 / coolstore (the data service's FetchScannedPalletForLocationRoom and FetchPalletDataForLocationRoom join a pallet's
+-- coolstore (the data service's FetchScannedPalletForLocationRoom and FetchPalletDataForLocationRoom join a pallet's
 -- column and height and show '' for LocationColumnId or LocationHeightId -1, the ids of a pallet located at no column or height)
 INSERT INTO [dbo].[LocationColumn] ([LocationColumnId], [LocationColumnCode]) VALUES (-1, 0);
 INSERT INTO [dbo].[LocationHeight] ([LocationHeightId], [LocationHeightCode]) VALUES (-1, 0);
 GO
--- issue 19 / truck loads (the data service's PrintTruckLoad: ReportDataFactory.GetTruckLoadsReportDataSource, which groups
+-- truck loads (the data service's PrintTruckLoad: ReportDataFactory.GetTruckLoadsReportDataSource, which groups
 -- it by pallet): one row a pack of each pallet on a truck load (Quantity 1), with its driver, transport company, the despatch
 -- it was loaded for, that despatch's order, customer and address; the spaces loaded, which no table holds, NULL.
 CREATE VIEW [dbo].[vw_TruckLoadsReport] AS
@@ -6164,7 +6164,7 @@ FROM [dbo].[TruckLoadPallet]
   LEFT JOIN [dbo].[Customer] ON [Order].CustomerID = Customer.CustomerID
   LEFT JOIN [dbo].[EntityAddress] ON Despatch.EntityAddressID = EntityAddress.EntityAddressId;
 GO
--- issue 19 / truck loads (the data service's GetTruckLoadPickingList): one row a pallet on a despatch, with the despatch's day,
+-- truck loads (the data service's GetTruckLoadPickingList): one row a pallet on a despatch, with the despatch's day,
 -- transport company and truck load number, the customer and its load priority, the pallet's room and row codes and product, and
 -- the count of the pallet's packs on the despatch
 CREATE VIEW [dbo].[vw_TruckLoadPickingList] AS
@@ -6185,7 +6185,7 @@ GROUP BY Despatch.DespatchDate, LocationRoom.LocationRoomCode, LocationRow.Locat
   Customer.CustomerCode, Product.ProductDescription, Customer.LoadPriority, Despatch.LocalTransportCompanyID, Pallet.PalletStatusId,
   DespatchPallet.PalletId, DespatchPallet.DespatchId;
 GO
--- issue 19 / truck loads (the data service's GetTruckLoadDespatchingList and PrintTruckLoadDispatchReport): one row a pack of
+-- truck loads (the data service's GetTruckLoadDespatchingList and PrintTruckLoadDispatchReport): one row a pack of
 -- each pallet despatched on a despatch of a truck load (Quantity 1; the list sums them a pallet), with the load's driver,
 -- transport company and facility, the despatch's order and customer, the pallet's room, type and product, and its truck load
 -- pallet row where it is loaded; the destination region, which no table holds, NULL.
@@ -6215,7 +6215,7 @@ FROM [dbo].[TruckLoad]
   LEFT JOIN [dbo].[Order] ON Despatch.OrderID = [Order].OrderID
   LEFT JOIN [dbo].[Customer] ON [Order].CustomerID = Customer.CustomerID;
 GO
--- issue 19 / quality (QMService's RecordSampleResult: RecordQualityManagerSample.RollUpQcLot): the packs of each pallet of a
+-- quality (QMService's RecordSampleResult: RecordQualityManagerSample.RollUpQcLot): the packs of each pallet of a
 -- packrun by QC lot, counted
 CREATE VIEW [dbo].[vw_PackrunQcLotPackSummary] AS
 SELECT PackJob.PackrunID AS PackrunId, Pack.PalletID AS PalletId, COUNT(Pack.PackID) AS Packs, Pack.PackrunQcLotId
@@ -6223,7 +6223,7 @@ FROM [dbo].[Pack]
   INNER JOIN [dbo].[PackJob] ON Pack.PackJobID = PackJob.PackJobID
 GROUP BY PackJob.PackrunID, Pack.PalletID, Pack.PackrunQcLotId;
 GO
--- issue 19 / FreshShift (FreshShiftService's GetGraderProductionData: FreshShiftProductionDataFetch's production quantity): the
+-- FreshShift (FreshShiftService's GetGraderProductionData: FreshShiftProductionDataFetch's production quantity): the
 -- packs of each packrun by day, variety, grade (fruit class), growing method, grower and planting (harvest area), counted, with
 -- their products' TCEs summed; the bulk TCEs, which no table holds, NULL.
 CREATE VIEW [dbo].[vw_FreshShiftProductionData] AS
@@ -6607,7 +6607,7 @@ FROM [dbo].[Pack]
   LEFT JOIN [dbo].[PrintingStationArea] ON Pack.PrintingStationAreaId = PrintingStationArea.PrintingStationAreaId
   LEFT JOIN [dbo].[PrintingStation] ON PrintingStationArea.PringtingStationId = PrintingStation.PrintingStationID;
 GO
--- issue 24, BusinessCentralExport's sales credits (010 BcSalesCredit): a credit note's header rows (one per credit note
+-- BusinessCentralExport's sales credits (010 BcSalesCredit): a credit note's header rows (one per credit note
 -- line, filtered on UnitPrice) with its order's customer, trader and date, and the lines it sends (each credited order
 -- line's product at the credit's rate). The return facility is the credit note's; the currency the credit's. No table
 -- ties a credit note line to a sub-variety, so SubVarietyCode is NULL (as vw_BcInvoiceLineDimension's).
@@ -6638,7 +6638,7 @@ FROM [dbo].[CreditNoteLine] cnl
   LEFT JOIN [dbo].[UnitOfMeasure] u ON u.[UnitOfMeasureId] = p.[DefaultUnitOfMeasureId]
 WHERE cnl.[DeletedDate] = '20991231';
 GO
--- issue 24, BusinessCentralExport's grower payment invoices (010 BcGrowerInvoiceDataFetch.FetchGrowerInvoices, for
+-- BusinessCentralExport's grower payment invoices (010 BcGrowerInvoiceDataFetch.FetchGrowerInvoices, for
 -- BcGrowerInvoice): a payment invoice's lines with its grower (the invoice's supplier, with the supplier's GL code and
 -- description), the line product's grade, size and unit of measure, the sub-variety of the line's planting, the
 -- invoice's supplier module, and its packrun's facility with that facility's accounting branch (as
@@ -6674,7 +6674,7 @@ GO
 -- a wasted pack of any product (so it allows mixed material) and whose packs Pallet.MovePacksToPallet takes without status checks.
 INSERT INTO [dbo].[Pallet] ([PalletId], [PalletNumber], [FullPalletNumber], [AllowMixedMaterial]) VALUES (-2, 'Waste', 'Waste', 1);
 GO
--- issue 37 / bin receipting (the data service's CreateReceiptedBinUnits: InwardsReceipt.ReceiptPalletToFacility receipts the rows of
+-- bin receipting (the data service's CreateReceiptedBinUnits: InwardsReceipt.ReceiptPalletToFacility receipts the rows of
 -- Pallet.FetchDataForReceiptTransaction, which joins the packaging material of a bin's handling unit and bin type, and its
 -- returnData is InwardsReceipt.LoadInwardsReceiptDetails, which joins a receipt's source facility, pick gang and intended run
 -- type): the -1 rows, the ids of none, as a bin type or handling unit with no packaging material and a grower's receipt leave them
@@ -6682,7 +6682,7 @@ INSERT INTO [dbo].[PackagingMaterial] ([PackagingMaterialId], [PackagingMaterial
 INSERT INTO [dbo].[Facility] ([FacilityId], [FacilityCode], [FacilityDescription]) VALUES (-1, 'N/A', 'N/A');
 INSERT INTO [dbo].[PickGang] ([PickGangId], [PickGangCode], [PickGangDescription]) VALUES (-1, 'N/A', 'N/A');
 INSERT INTO [dbo].[IntendedRunType] ([IntendedRunTypeId], [IntendedRunTypeCode], [IntendedRunTypeDescription]) VALUES (-1, 'N/A', 'N/A');
--- issue 41: the -1 rows of a product with no brand, size or grade (InwardsReceipt.LoadInwardsReceiptData joins them), and of
+-- The -1 rows of a product with no brand, size or grade (InwardsReceipt.LoadInwardsReceiptData joins them), and of
 -- a sale with no market, exporter or carrier (010's DispatchDataFetch joins its market and carrier, and vw_DespatchWebApiData
 -- gives their codes to DispatchWebApiExport); Market -1 is the one PalletMarket.AddAvailableMarkets skips
 INSERT INTO [dbo].[Brand] ([BrandId], [BrandCode], [BrandDescription]) VALUES (-1, 'N/A', 'N/A');
@@ -6691,14 +6691,14 @@ INSERT INTO [dbo].[Grade] ([GradeId], [GradeCode], [GradeDescription]) VALUES (-
 INSERT INTO [dbo].[Market] ([MarketId], [MarketCode], [MarketDescription]) VALUES (-1, 'N/A', 'N/A');
 INSERT INTO [dbo].[Marketer] ([MarketerId], [MarketerCode], [MarketerDescription]) VALUES (-1, 'N/A', 'N/A');
 INSERT INTO [dbo].[TransportCompany] ([TransportCompanyId], [TransportCompanyCode], [TransportCompanyDescription]) VALUES (-1, 'N/A', 'N/A');
--- issue 45: the -1 rows of a despatch with no container type, an order with no currency, a packrun with no packing attribute
+-- The -1 rows of a despatch with no container type, an order with no currency, a packrun with no packing attribute
 -- and a facility with no packer (vw_DespatchWebApiData gives their codes to DispatchWebApiExport)
 INSERT INTO [dbo].[ContainerType] ([ContainerTypeId], [ContainerTypeCode], [ContainerTypeDescription]) VALUES (-1, 'N/A', 'N/A');
 INSERT INTO [dbo].[Currency] ([CurrencyId], [CurrencyCode], [CurrencyDescription]) VALUES (-1, 'N/A', 'N/A');
 INSERT INTO [dbo].[PackingAttribute] ([PackingAttributeId], [PackingAttributeCode], [PackingAttributeDescription]) VALUES (-1, 'N/A', 'N/A');
 INSERT INTO [dbo].[Packer] ([PackerId], [PackerCode], [PackerDescription]) VALUES (-1, 'N/A', 'N/A');
 GO
--- issue 24, BusinessCentralExport's purchase orders (010 BcPurchaseOrder): a purchase order's header rows (one per
+-- BusinessCentralExport's purchase orders (010 BcPurchaseOrder): a purchase order's header rows (one per
 -- purchase order line, filtered on UnitPrice) with its receipt's supplier (and the production company of the
 -- supplier's entity), receipt type and receiving facility, the lines it sends (each line's product grade and size, the
 -- line's unit of measure, the supplier's GL code and the facility's accounting branch) and its sundry costs (their
@@ -6745,7 +6745,7 @@ FROM [dbo].[PurchaseOrderSundryCost] posc
   LEFT JOIN [dbo].[AccountingBranch] ab ON ab.[AccountingBranchId] = f.[AccountingBranchId]
 WHERE posc.[DeletedDate] = '20991231';
 GO
--- issue 24, BusinessCentralExport's packaging consumption (010 BcPackagingConsumption): the packaging material transactions
+-- BusinessCentralExport's packaging consumption (010 BcPackagingConsumption): the packaging material transactions
 -- (one row per TransPackagingMaterialInventory with its header, type, material, facility, bin and the facility's accounting
 -- branch; PostingDate is the header's transaction date), and per packrun its planting's sub-variety and its facility's branch.
 CREATE VIEW [dbo].[vw_BcPackagingConsumptionLine] AS
@@ -6778,7 +6778,7 @@ FROM [dbo].[PackToSubProduct] ps
   INNER JOIN [dbo].[Product] p ON p.[ProductId] = ps.[ProductId]
 WHERE ps.[DeletedDate] > GETDATE();
 GO
--- issue 34 / grower returns export (010 GrowerReturnExportPaymentsPlus): the grower returns not yet exported, one row a
+-- grower returns export (010 GrowerReturnExportPaymentsPlus): the grower returns not yet exported, one row a
 -- return: the load out number is its order's number, the material, fruit size and class the order line's product code,
 -- size and grade, the KPIN the grower's supplier code; trays are the packs in tray equivalents (the product's TCE), the
 -- amount the packs at the return's unit price.
@@ -6795,7 +6795,7 @@ FROM [dbo].[GrowerReturn] gr
   LEFT JOIN [dbo].[Grade] g ON g.[GradeId] = p.[GradeId]
 WHERE gr.[Exported] = 0 AND gr.[DeletedDate] > GETDATE();
 GO
--- issue 34 / custom-format export of a packrun (010 PackrunCustomFileExport): a packrun, one row a pallet allocated to it
+-- custom-format export of a packrun (010 PackrunCustomFileExport): a packrun, one row a pallet allocated to it
 -- (Pallet.AllocatedPackrunId; a packrun with none gives one row without a pallet) with the pallet's product, its variety,
 -- grade, produce, handling unit, size and brand; the 10-digit pallet number is the pallet number's last ten digits.
 CREATE VIEW [dbo].[vw_CustomFileExportPackrunData] AS
@@ -6818,7 +6818,7 @@ FROM [dbo].[Packrun] pr
   LEFT JOIN [dbo].[ProductSize] ps ON ps.[ProductSizeId] = p.[ProductSizeId]
   LEFT JOIN [dbo].[Brand] b ON b.[BrandId] = p.[BrandID];
 GO
--- issue 34 / custom-format export of an inwards receipt (010 InwardsReceiptCustomFileExport): a receipt, one row a line of
+-- custom-format export of an inwards receipt (010 InwardsReceiptCustomFileExport): a receipt, one row a line of
 -- each of its pallets (InwardsReceiptPallet, PalletLine) with the line's product (produce, variety, brand, grade, size,
 -- handling unit, country of origin, growing method) and batch planting, the pallet's type, the receipt's grower, transport
 -- company and shipment (booking, release, waybill, vessel, voyage, load port, shipping company, departure) and container;
@@ -6866,7 +6866,7 @@ FROM [dbo].[InwardsReceipt] ir
   LEFT JOIN [dbo].[ShippingContainer] sc ON sc.[InwardsReceiptId] = ir.[InwardsReceiptId] AND sc.[DeletedDate] > GETDATE()
   LEFT JOIN [dbo].[ContainerType] ct ON ct.[ContainerTypeId] = sc.[ContainerTypeId];
 GO
--- issue 34 / custom-format export of operational costs (010 OperationalCostCustomFileExport): one row a cost (KeyId its
+-- custom-format export of operational costs (010 OperationalCostCustomFileExport): one row a cost (KeyId its
 -- id) of a purchase order (type 1, the order's sundry costs), despatch (2, its sundry costs), packrun (3, its operational
 -- costs) or credit note (4, its operational costs), ObjectID the order, despatch, packrun or credit note: the vendor with
 -- its invoice address, the vendor's invoice number and date, the sundry cost type's accounting code and tax type, the
@@ -6899,7 +6899,7 @@ FROM (
   LEFT JOIN [dbo].[Vendor] vd ON vd.[VendorId] = c.[VendorId]
   LEFT JOIN [dbo].[EntityAddress] ea ON ea.[EntityId] = vd.[EntityId] AND ea.[IsInvoiceAddress] = 1 AND ea.[DeletedDate] > GETDATE();
 GO
--- issue 34 / Norrero freight EDI (010 NorreroEdiExport.ExportEdiFile): a despatch's packs, one row a pallet type, handling unit
+-- Norrero freight EDI (010 NorreroEdiExport.ExportEdiFile): a despatch's packs, one row a pallet type, handling unit
 -- and variety with their units, weight and pallets; the receiver is the entity of the despatch's delivery address, the marketer
 -- the order's; Exported is the despatch's ConsignmentRequiresUpdate, which the export sets.
 CREATE VIEW [dbo].[vw_NorreRoEdiExport] AS
@@ -6930,7 +6930,7 @@ GROUP BY d.[DespatchID], d.[DespatchRef], d.[DespatchDate], o.[OrderNumber], pt.
   da.[POBOX], da.[Suburb], da.[CityTown], d.[ConsignmentRequiresUpdate], pr.[ProduceDescription], v.[VarietyId], v.[VarietyCode],
   v.[VarietyDescription], m.[MarketerDescription], cg.[EdiExportFormatId], da.[GardeLinAddress], c.[ExportCustomer];
 GO
--- issue 34 / Dalnonex freight EDI (010 DalnonexEdiExporter.ExportEdiFile): a despatch's packs, one row a pallet, product and
+-- Dalnonex freight EDI (010 DalnonexEdiExporter.ExportEdiFile): a despatch's packs, one row a pallet, product and
 -- packrun with the count and weight of its packs (gross adds each pack's handling unit tare); Serial is filled by the export;
 -- Exported is the despatch's ConsignmentRequiresUpdate, which the export sets.
 CREATE VIEW [dbo].[vw_DalnonexFreightEdiExport] AS
@@ -6951,7 +6951,7 @@ WHERE dp.[DeletedDate] > GETDATE()
 GROUP BY d.[DespatchID], d.[DespatchRef], o.[OrderNumber], p.[ExternalProductBarCode], p.[ProductCode], p.[ProductDescription],
   prn.[PackrunCode], pa.[PalletNumber], d.[ConsignmentRequiresUpdate];
 GO
--- issue 34 / Zenrolor freight EDI (010 ZenrolorEdiExporter.ExportEdiFile, despatches): a despatch's packs, one row a product
+-- Zenrolor freight EDI (010 ZenrolorEdiExporter.ExportEdiFile, despatches): a despatch's packs, one row a product
 -- (Type 0), collected from the source facility's entity address of the delivery address's type and delivered to the
 -- despatch's delivery address, each with its freight address code; the customer code is the customer's freight payee code,
 -- the item its product freight code; Exported is the despatch's ConsignmentRequiresUpdate, which the export sets.
@@ -6987,7 +6987,7 @@ GROUP BY d.[DespatchID], c.[FreightPayeeCode], d.[DespatchDate], d.[DespatchRef]
   fc.[ProductFreightCodeDescription], da.[EntityAddressId], ca.[EntityAddressId], p.[ProductCode], o.[DespatchDocComment], da.[CareOf],
   cg.[EdiExportFormatId], d.[ConsignmentRequiresUpdate];
 GO
--- issue 34 / stock-on-hand EDI (the stock table of 008 vw_StockOnHandEDIExportList.ListAsDataTable, which 010
+-- stock-on-hand EDI (the stock table of 008 vw_StockOnHandEDIExportList.ListAsDataTable, which 010
 -- SyviVikSOHEDIExport.ExportEDIFile writes): the packs on pallets, one row a pallet, product, packrun and batch with its
 -- count and weight of packs; grower from the pack's planting.
 CREATE VIEW [dbo].[vw_StockOnHandEDIExportList] AS
@@ -7022,7 +7022,7 @@ GROUP BY pa.[FacilityId], f.[FacilityCode], prn.[PackrunCode], s.[SupplierId], s
   pr.[ProduceCode], p.[ProductId], p.[ProductCode], p.[ProductDescription], pa.[PalletNumber], s.[SupplierDescription], p.[InwardsProduct],
   pl.[PlantingId], p.[ExternalProductCode], pty.[IsBinPalletType], p.[FruitPerPack], pa.[PalletStatusId];
 GO
--- issue 34 / B2Be purchase-order amendment (010 B2bePOAExport.ExportPOAFile): the rows of the B2Be invoice's view
+-- B2Be purchase-order amendment (010 B2bePOAExport.ExportPOAFile): the rows of the B2Be invoice's view
 -- (vw_B2beEdiExport: a despatch's order lines by the source facility's addresses, with the customer's delivery address).
 CREATE VIEW [dbo].[vw_B2bePoaExport] AS
 SELECT [DespatchID], [OrderID], [EntityAddressId], [PONumber], [POVersion], [OrderDate], [DispatchDate], [VendorCode], [CustomerCode],
@@ -7031,7 +7031,7 @@ SELECT [DespatchID], [OrderID], [EntityAddressId], [PONumber], [POVersion], [Ord
   [UnitPrice], [ProductGSTApplicable]
 FROM [dbo].[vw_B2beEdiExport];
 GO
--- issue 34 / TrueCommerce ASN (010 TrueCommerceASNExport.ExportASNFile, through DespatchASNExportFactory): a despatch's packs,
+-- TrueCommerce ASN (010 TrueCommerceASNExport.ExportASNFile, through DespatchASNExportFactory): a despatch's packs,
 -- one row a pallet, order line, product and packrun with the count (Quantity, QuantityShipped, ofCartonsShipped) and weight of its
 -- packs; shipped to the despatch's delivery address, from the source facility's entity address of that address type, by the local
 -- carrier; UCC128 and EANUCCBillOfLadingNumber are the pallet's number (the export adds the company prefix and check digit).
@@ -7093,7 +7093,7 @@ GROUP BY d.[DespatchID], o.[OrderID], c.[ExternalCustomerCode], tc.[SCAC], d.[Co
   ol.[OrderedProductOrderLineId], ol.[LineNumber], p.[ExternalProductBarCode], p.[ProductDescription], u.[OrderUnitTypeCode], ol.[Quantity],
   ol.[PricePerUnit], p.[Weight], prn.[PackrunCode], h.[HandlingUnitCode];
 GO
--- issue 36 / 003 pay-run snapshot (PaymentCreator.CreatePaymentSnapshot through PaymentPricingDataProvider.FetchPricingDataSource,
+-- 003 pay-run snapshot (PaymentCreator.CreatePaymentSnapshot through PaymentPricingDataProvider.FetchPricingDataSource,
 -- vw_PaymentPricingReceived.FetchReceivedForPayments): one row a pack received on an inwards receipt, with its payment account (the
 -- pack's) and group, its planting's grower, module, variety, sub-variety, produce and season, the receipt and its pallet's pick type;
 -- ReceivedTce the product's TCE, ReceivedUnits 1, ReceivedWeight the pack's weight; PaymentNote, IsBin and DefaultRate, which no
@@ -7122,7 +7122,7 @@ FROM [dbo].[InwardsReceiptPack]
   LEFT JOIN [dbo].[Pallet] ON Pallet.PalletId = Pack.PalletID
   LEFT JOIN [dbo].[PickType] ON PickType.PickTypeId = Pallet.PickTypeId;
 GO
--- issue 36 / 003 pay-run snapshot (FetchPricingDataSource, vw_PaymentPricingSales.GetSalesForPricing): one row a despatch product
+-- 003 pay-run snapshot (FetchPricingDataSource, vw_PaymentPricingSales.GetSalesForPricing): one row a despatch product
 -- summary (014's profit and loss), sold for its payment account: SalesTotal, SalesActual and GrossSales its quantity at its sale unit
 -- price, SoldTce its quantity at the product's TCE, SoldWeight its weight, the planting its batch's, the freight charge type its
 -- despatch's (-1 without one); the despatch, payment account, credit and debit costs, which these rows do not carry, 0.
@@ -7144,7 +7144,7 @@ FROM [dbo].[DespatchProductSummary] dps
   LEFT JOIN [dbo].[Despatch] ON Despatch.DespatchID = dps.DespatchID
   LEFT JOIN [dbo].[FreightCharge] ON FreightCharge.FreightChargeId = Despatch.FreightChargeId;
 GO
--- issue 36 / 003 pay-run snapshot (FetchPricingDataSource, PaymentPricingDataProvider.FetchPaymentAccountSubsidies): one row a
+-- 003 pay-run snapshot (FetchPricingDataSource, PaymentPricingDataProvider.FetchPaymentAccountSubsidies): one row a
 -- payment account's subsidy, with its grower, module and planting; SalesTotal and TotalSubsidies its amount, ReceiptedDate the day
 -- it was entered.
 CREATE VIEW [dbo].[vw_PaymentPricingSubsidies] AS
@@ -7163,7 +7163,7 @@ FROM [dbo].[PaymentAccountSubsidy] pas
   LEFT JOIN [dbo].[Produce] ON Produce.ProduceId = Planting.ProduceId
 WHERE pas.DeletedDate > GETDATE();
 GO
--- issue 36 / 007 manual pool assignment (PaymentPoolProductAssignment.AssignProductToPool, and PaymentPoolDataFactory's pool data):
+-- 007 manual pool assignment (PaymentPoolProductAssignment.AssignProductToPool, and PaymentPoolDataFactory's pool data):
 -- one row a pack with the characteristics a pool selects by: its product's, its grower's (its planting's supplier: growing region,
 -- payment flags), its batch's payment run (PaymentRunId) and its packrun's (PackrunPaymentRunId), the despatch it went on with its
 -- order's customer, the pool it is in; Quantity 1, Tce the product's; InternalSalesPackrunId the packrun its pallet was tipped into.
@@ -7205,12 +7205,12 @@ FROM [dbo].[Pack]
   LEFT JOIN [dbo].[PaymentPool] ON PaymentPool.PaymentPoolId = Pack.PaymentPoolId
 WHERE Pack.DeletedDate > GETDATE();
 GO
--- issue 36 / 007 manual pool assignment (AssignProductToPool's internal sales, PaymentPoolDataFactory.AddInternalSalesData): the
+-- 007 manual pool assignment (AssignProductToPool's internal sales, PaymentPoolDataFactory.AddInternalSalesData): the
 -- pool's packs sold internally, those on pallets tipped into another packrun.
 CREATE VIEW [dbo].[vw_PaymentPoolInternalSales] AS
 SELECT * FROM [dbo].[vw_PaymentPoolProduct] WHERE InternalSalesPackrunId > 0;
 GO
--- issue 36 / 016 ReportHelper.CreateBillofLading (the SELRETOR bill of lading, also e-mailed by EmailBillofLading): the
+-- 016 ReportHelper.CreateBillofLading (the SELRETOR bill of lading, also e-mailed by EmailBillofLading): the
 -- delivery docket's rows, one a despatched pack, with its despatch's bill of lading comments.
 CREATE VIEW [dbo].[vw_SELRETORBillOfLading] AS
 SELECT dd.[DespatchID], dd.[DespatchDate], dd.[OrderID], dd.[OrderNumber], dd.[PONumber], dd.[SourceFacilityDescription],
@@ -7220,7 +7220,7 @@ SELECT dd.[DespatchID], dd.[DespatchDate], dd.[OrderID], dd.[OrderNumber], dd.[P
   dd.[DestinationPostCode], dd.[DestinationCountry], dd.[PalletNumber]
 FROM [dbo].[vw_DeliveryDocket] dd;
 GO
--- issue 36 / 016 ReportHelper.CreatePickTicketReport (the SELRETOR pick ticket): a row per pallet and order line of a
+-- 016 ReportHelper.CreatePickTicketReport (the SELRETOR pick ticket): a row per pallet and order line of a
 -- despatch, FullPalletQuantity its packs on the despatch, with the ship-to address (the despatch's), the warehouse
 -- (its source facility and the facility's address), the carrier (local transport company), the shipper (the order's
 -- marketer), the order's trader, payment method and terms, and the first pack's batch as the lot number.
@@ -7262,7 +7262,7 @@ GROUP BY da.[StreetNumber], da.[StreetRoad], da.[Suburb], da.[CityTown], da.[Cou
   o.[PaymentTerms], o.[OrderDate], d.[PickTicketComments], pm.[PaymentMethodDescription], pa.[PalletNumber], pa.[AlternatePalletNumber],
   ol.[Quantity], fc.[FreightChargeCode];
 GO
--- issue 36 / 016 ReportHelper.CreateOrderConfirmationReport (ReportDataFactory.GetOrderConfirmationDataSource): a row per
+-- 016 ReportHelper.CreateOrderConfirmationReport (ReportDataFactory.GetOrderConfirmationDataSource): a row per
 -- order line of a despatch, with its order's shipping (vessel, voyage, ports, shipping company, market, currency) and the
 -- despatch's container; PackQuantity the line's quantity, NettWeight that times the product's weight, PricePerKG the
 -- line's price over it. No table holds a shipping mark or a gross weight: Mark and GrossWeight are NULL.
@@ -7286,7 +7286,7 @@ FROM [dbo].[OrderLine] ol
   LEFT JOIN [dbo].[Market] mk ON mk.[MarketId] = o.[MarketId]
 WHERE ol.[DeletedDate] > GETDATE();
 GO
--- issue 36 / 016 ReportHelper.CreateOrderSummaryReport (ReportDataFactory.GetOrderSummaryReportDataSource): a row per
+-- 016 ReportHelper.CreateOrderSummaryReport (ReportDataFactory.GetOrderSummaryReportDataSource): a row per
 -- order line, with its order, status, type, unit, customer and group, product, the line's despatch (its date and local
 -- transport company), the order's trader and supplier module; AmountDefaultCurrency the amount over the exchange rate.
 CREATE VIEW [dbo].[vw_OrderSummaryReport] AS
@@ -7313,7 +7313,7 @@ FROM [dbo].[OrderLine] ol
   LEFT JOIN [dbo].[Currency] cur ON cur.[CurrencyId] = o.[CurrencyId]
   LEFT JOIN [dbo].[Facility] f ON f.[FacilityId] = o.[FacilityId];
 GO
--- issue 36 / 016 ReportHelper.CreateProductInventoryReport and WebPortalReportHelper.GetInventoryReport: the packs in
+-- 016 ReportHelper.CreateProductInventoryReport and WebPortalReportHelper.GetInventoryReport: the packs in
 -- store (status 2) counted per product, the facility of their pallet and their grower (the planting's supplier).
 CREATE VIEW [dbo].[vw_ProductInventoryList] AS
 SELECT pr.[ProductId], pr.[ProductCode], pr.[ProductDescription], pr.[ProductSizeId], ps.[ProductSizeCode], pr.[GradeId], g.[GradeCode],
@@ -7338,7 +7338,7 @@ GROUP BY pr.[ProductId], pr.[ProductCode], pr.[ProductDescription], pr.[ProductS
   pr.[ProduceId], pd.[ProduceDescription], pr.[VarietyId], v.[VarietyDescription], pr.[BrandID], b.[BrandDescription], pa.[FacilityId],
   f.[FacilityDescription], sm.[SupplierId], s.[SupplierDescription], h.[CountUnitsAtPalletLevel], pr.[HandlingUnitId], h.[HandlingUnitCode];
 GO
--- issue 36 / 016 WebPortalReportHelper.GetInventoryReport (008 WebPortalSecurityObject): the objects (suppliers,
+-- 016 WebPortalReportHelper.GetInventoryReport (008 WebPortalSecurityObject): the objects (suppliers,
 -- facilities, ...) that a web portal user's security group grants for each functionality.
 CREATE VIEW [dbo].[vw_WebPortalUserObjectIds] AS
 SELECT u.[ASPUserId], o.[AttributeTypeId], o.[ObjectId], sgf.[FunctionalityId]
@@ -7347,7 +7347,7 @@ FROM [dbo].[WebPortalUser] u
   INNER JOIN [dbo].[SecurityGroupFunctionalityObject] o ON o.[SecurityGroupFunctionalityId] = sgf.[SecurityGroupFunctionalityId]
 WHERE u.[DeletedDate] > GETDATE() AND o.[DeletedDate] > GETDATE();
 GO
--- issue 36 / 016 ReportHelper.CreateDorrotiaDeclarationOfConformity (the squash exporters' declaration of conformity,
+-- 016 ReportHelper.CreateDorrotiaDeclarationOfConformity (the squash exporters' declaration of conformity,
 -- DeclarationOfConformitySquash): one row a despatched pack of an order, with its despatch's container and shipping, the
 -- order's inspection, vessel, ports and export permit, the pallet, product, planting (its SMUT certificate), grower,
 -- marketer and market; Quantity 1, Kgs, net and payload weight the pack's weight. No table holds the days to
@@ -7381,7 +7381,7 @@ FROM [dbo].[DespatchPack] dpk
   LEFT JOIN [dbo].[Port] dp ON dp.[PortId] = o.[PortId]
 WHERE dpk.[DeletedDate] > GETDATE();
 GO
--- issue 36 / 016 ReportHelper.CreateStatementOfConformity (vw_StatementOfConformity.FetchReportData sums it per grower):
+-- 016 ReportHelper.CreateStatementOfConformity (vw_StatementOfConformity.FetchReportData sums it per grower):
 -- one row a pallet and grower (the planting's supplier) despatched on an order, with the order's marketer and the
 -- weight of the grower's packs on the pallet.
 CREATE VIEW [dbo].[vw_StatementOfConformity] AS
@@ -7398,7 +7398,7 @@ FROM [dbo].[DespatchPack] dpk
 WHERE dpk.[DeletedDate] > GETDATE()
 GROUP BY o.[OrderID], o.[OrderNumber], m.[MarketerDescription], pa.[PalletNumber], s.[SupplierCode];
 GO
--- issue 36 / 016 ReportHelper.CreateSalesConfirmationReport (the SELRETOR sale confirmation of a despatch): a row per
+-- 016 ReportHelper.CreateSalesConfirmationReport (the SELRETOR sale confirmation of a despatch): a row per
 -- order line despatched, Weight its quantity times the product's weight, with the ship-to address (the despatch's),
 -- the warehouse (its source facility and the facility's address), the carrier (local transport company), the shipper
 -- (the order's marketer), the order's trader, payment method and terms.

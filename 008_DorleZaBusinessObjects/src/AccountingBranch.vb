@@ -630,7 +630,6 @@ Public Class AccountingBranch
                 With accountsFilterArgs
                     For Each accountsAssignedId In checkedValues
 
-                        accountsAssignedId = CType(accountsAssignedId, Integer)
 
 
                         .ClearFilterParameters()
@@ -658,7 +657,6 @@ Public Class AccountingBranch
                     For Each accountsAssignedId In unCheckedValues
 
 
-                        accountsAssignedId = CType(accountsAssignedId, Integer)
                         .ClearFilterParameters()
                         .Id() = accountsAssignedId
 

@@ -281,12 +281,12 @@ Public Class BatchCreationRule
             ' Nothing for a Date is 01/01/0001. It is stored as Constants.EmptyDateValue, so
             ' both mean not deleted, and RecordIsDeleted is true for any other date, including
             ' a future one.
-            If CDate(Value) = CDate(Nothing) Then
+            If Value = CDate(Nothing) Then
                 Value = Constants.EmptyDateValue
 
             End If
 
-            RecordIsDeleted = (CDate(Value) <> Constants.EmptyDateValue)
+            RecordIsDeleted = (Value <> Constants.EmptyDateValue)
             mDataRow.Item(FieldNames.DeletedDate) = Value
 
         End Set

@@ -21,9 +21,9 @@ Public Class ColourGenerator
                     inc += 1
                 End If
                 colours.Add(Color.FromArgb(
-                            CInt(If((red - green) < 0, ((red - green) * -1), (red - green))),
-                            CInt(green),
-                            CInt(red)))
+                            If((red - green) < 0, ((red - green) * -1), (red - green)),
+                            green,
+                            red))
                 red = red + step1
                 green = green - step1
             Next

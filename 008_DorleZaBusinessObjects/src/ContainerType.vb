@@ -1288,7 +1288,7 @@ Public Class ContainerType
             ' Reads the column directly, so a DBNull id here throws InvalidCastException
             ' instead of becoming 0 as it does in the ID getter.
             mbIsNew = (CInt(mDataRow("ContainerTypeId")) = 0)
-            RecordIsDeleted = CDate(Me.DeletedDate) <> Constants.EmptyDateValue
+            RecordIsDeleted = Me.DeletedDate <> Constants.EmptyDateValue
         End Set
     End Property
 #End Region

@@ -266,7 +266,7 @@ Public Class CreditHandlingUnitSummary
       ' The Date default (Nothing) is stored as EmptyDateValue, and RecordIsDeleted follows: any
       ' other date marks the record deleted.
       If value = #12:00:00 AM# Then value = Torvovia.Interfaces.Constants.EmptyDateValue
-      Me.RecordIsDeleted = (CDate(value) <> Torvovia.Interfaces.Constants.EmptyDateValue)
+      Me.RecordIsDeleted = (value <> Torvovia.Interfaces.Constants.EmptyDateValue)
       Me.mDataRow(Me.FieldNames.DeletedDate) = value
     End Set
   End Property

@@ -1168,11 +1168,11 @@ Partial Public Class CreditNote
 
 				Dim obj As New CreditNoteLine(mSysArgs, mDbTransaction)
 				Dim intConstraintCount As Integer = obj.RecordCountByCreditNoteId(value, Date.Now)
-				If CInt(intConstraintCount) > 0 Then CType(result, MethodResult).ErrorMessage &= c & " is currently assigned to " & intConstraintCount & " " & obj.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
+				If intConstraintCount > 0 Then CType(result, MethodResult).ErrorMessage &= c & " is currently assigned to " & intConstraintCount & " " & obj.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
 
 				Dim objCreditPallet As New CreditPallet(mSysArgs, mDbTransaction)
 				Dim intConstraintCountCreditPallet As Integer = objCreditPallet.RecordCountByCreditNoteId(value, Date.Now)
-				If CInt(intConstraintCountCreditPallet) > 0 Then CType(result, MethodResult).ErrorMessage &= c & " is currently assigned to " & intConstraintCountCreditPallet & " " & objCreditPallet.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
+				If intConstraintCountCreditPallet > 0 Then CType(result, MethodResult).ErrorMessage &= c & " is currently assigned to " & intConstraintCountCreditPallet & " " & objCreditPallet.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
 
 				' Errors block the delete even when ignoreWarnings is True; only the warning
 				' check is skipped.

@@ -855,7 +855,7 @@ Implements DorleZa.Interfaces.IBulkTransactionClass
                     Dim itm As Integer
                     ' Step 1: Insert new records
                     For Each itm In checkedValues
-                        Dim intItm As Integer = CType(itm, Integer)
+                        Dim intItm As Integer = itm
                         ' Skip if this is already a valid record for this ID                    
                         .ClearFilterParameters()
                         .CreditNoteId = intParentId
@@ -879,7 +879,7 @@ Implements DorleZa.Interfaces.IBulkTransactionClass
 
                     '  Step 2: Remove (delete) new records
                     For Each itm In unCheckedValues
-                        Dim intItm As Integer = CType(itm, Integer)
+                        Dim intItm As Integer = itm
 
                         .ClearFilterParameters()
                         .CreditNoteId = intParentId
@@ -1303,7 +1303,7 @@ Implements DorleZa.Interfaces.IBulkTransactionClass
         For Each newRow In resultTable.Rows
             newObject = New CreditPallet(mSysArgs, mDbTransaction)
             newObject.OpenRecordByDataRow(newRow)
-            objList.Add(CType(newObject, CreditPallet))
+            objList.Add(newObject)
         Next
         ' The results are held in memory. Further LINQ operators on the returned IQueryable do not
         ' run SQL.

@@ -311,8 +311,7 @@ Public Class CustomFileFormatExportSource
 			Return False
 		Else
 			Dim f As New FilterArguments
-			Dim fArgs As FilterArguments = CType(f, FilterArguments)
-			With fArgs
+			With f
 				.ClearFilterParameters()
 				.Id("=") = CInt(value)
 			End With
@@ -343,7 +342,7 @@ Public Class CustomFileFormatExportSource
 		End If
 
 		Dim filterArgs As New FilterArguments
-		With CType(filterArgs, FilterArguments)
+		With filterArgs
 			.ClearFilterParameters()
 			.Id("=") = CInt(value)
 		End With
@@ -358,7 +357,7 @@ Public Class CustomFileFormatExportSource
 #Region "OpenRecordBy Methods (Overloaded)"
 	Public Function OpenRecordByCustomFileFormatExportSourceCode(ByVal customFileFormatExportSourceCode As String) As IMethodResult
 		Dim filterArgs As New FilterArguments
-		With CType(filterArgs, FilterArguments)
+		With filterArgs
 			.ClearFilterParameters()
 			.CustomFileFormatExportSourceCode("=") = customFileFormatExportSourceCode
 		End With
@@ -368,7 +367,7 @@ Public Class CustomFileFormatExportSource
 
 	Public Function RecordExistsForCustomFileFormatExportSourceCode(ByVal customFileFormatExportSourceCode As String) As Boolean
 		Dim filterArgs As New FilterArguments
-		With CType(filterArgs, FilterArguments)
+		With filterArgs
 			.ClearFilterParameters()
 			.CustomFileFormatExportSourceCode("=") = customFileFormatExportSourceCode
 		End With
@@ -497,7 +496,7 @@ Public Class CustomFileFormatExportSource
 		' Add Records
 
 		Dim datCustomFileFormatExportSource As New CustomFileFormatExportSource.FilterArguments
-		With CType(datCustomFileFormatExportSource, CustomFileFormatExportSource.FilterArguments)
+		With datCustomFileFormatExportSource
 
 			Dim checkedValue As Integer
 			For i As Integer = 0 To checkedValues.Length - 1
@@ -654,7 +653,7 @@ Public Class CustomFileFormatExportSource
 	Protected Overridable Sub ValidateRecordUsingDatabase(ByVal errors As List(Of IValidateRecordResult))
 
 		Dim filterArgs As New FilterArguments
-		With CType(filterArgs, FilterArguments)
+		With filterArgs
 			.ClearFilterParameters()
 			.CustomFileFormatExportSourceCode("=") = CustomFileFormatExportSourceCode
 			' The record's own Id is excluded, so re-saving an existing row does not clash
@@ -681,7 +680,7 @@ Public Class CustomFileFormatExportSource
 		If "ConcurTimeStamp".Length = 0 Then Return True
 
 		Dim filterArgs As New FilterArguments
-		With CType(filterArgs, FilterArguments)
+		With filterArgs
 			.ClearFilterParameters()
 			.Id("=") = CInt(OldId)
 			.ConcurTimeStamp("=") = ConcurTimeStamp
@@ -744,7 +743,7 @@ Public Class CustomFileFormatExportSource
 			End If
 
 			Dim filterArgs As New FilterArguments
-			With CType(filterArgs, FilterArguments)
+			With filterArgs
 				.ClearFilterParameters()
 				.Id("=") = CInt(value)
 			End With
@@ -1175,7 +1174,7 @@ Public Class CustomFileFormatExportSource
 
 	Public Function CustomFileFormatExportSourcesByDeletedDate(ByVal value As Date) As IQueryable(Of CustomFileFormatExportSource)
 		Dim filterArgs As New FilterArguments
-		With CType(filterArgs, FilterArguments)
+		With filterArgs
 			' This adds a >= condition on DeletedDate on top of the default parameter the
 			' constructor placed on the filter.
 			.DeletedDate(">=") = value
@@ -1185,7 +1184,7 @@ Public Class CustomFileFormatExportSource
 
 	Public Function ListAsDataTableByDeletedDate(ByVal value As Date) As DataTable
 		Dim filterArgs As New FilterArguments
-		With CType(filterArgs, FilterArguments)
+		With filterArgs
 			.DeletedDate(">=") = value
 		End With
 		Return ListAsDataTable(filterArgs)
@@ -1193,7 +1192,7 @@ Public Class CustomFileFormatExportSource
 
 	Public Function ListAsCustomFileFormatExportSourcesByDeletedDate(ByVal value As Date) As List(Of CustomFileFormatExportSource)
 		Dim filterArgs As New FilterArguments
-		With CType(filterArgs, FilterArguments)
+		With filterArgs
 			.DeletedDate(">=") = value
 		End With
 		Return ListAsCustomFileFormatExportSources(filterArgs)
@@ -1201,7 +1200,7 @@ Public Class CustomFileFormatExportSource
 
 	Public Function FetchListForComboControlByDeletedDate(ByVal value As Date) As DataTable
 		Dim filterArgs As New FilterArguments
-		With CType(filterArgs, FilterArguments)
+		With filterArgs
 			.DeletedDate(">=") = value
 		End With
 		Return FetchListForComboControl(filterArgs)
@@ -1209,7 +1208,7 @@ Public Class CustomFileFormatExportSource
 
 	Public Function RecordCountByDeletedDate(ByVal value As Date) As Integer
 		Dim filterArgs As New FilterArguments
-		With CType(filterArgs, FilterArguments)
+		With filterArgs
 			.DeletedDate(">=") = value
 		End With
 		Return RecordCount(filterArgs)

@@ -945,7 +945,7 @@ Public Class CustomerFile
     Public Function DeleteRecordsByFileObjectTypeId(ByVal value As Integer, ByVal bBroadCastEvents As Boolean,
                 ByVal bIgnoreWarnings As Boolean) As IMethodResult
         Dim objFilterArgs As CustomerFile.FilterArguments = GetDeleteFilterArguments()
-        objFilterArgs.FileObjectTypeId = CType(value, Integer)
+        objFilterArgs.FileObjectTypeId = value
         Return DeleteRecordsByFilterArguments(objFilterArgs, bBroadCastEvents, bIgnoreWarnings)
     End Function
 

@@ -1198,7 +1198,7 @@ Public Class CustomerMobileProduct
     Public Function CustomerMobileProductsByDeletedDate(ByVal value As Date) As IQueryable(Of CustomerMobileProduct)
 
         Dim filterArgs As New FilterArguments
-        filterArgs.DeletedDate(">=") = CDate(value)
+        filterArgs.DeletedDate(">=") = value
         Return CustomerMobileProducts(filterArgs)
 
     End Function
@@ -1206,7 +1206,7 @@ Public Class CustomerMobileProduct
     Public Function ListAsDataTableByDeletedDate(ByVal value As Date) As DataTable
 
         Dim filterArgs As New FilterArguments
-        filterArgs.DeletedDate(">=") = CDate(value)
+        filterArgs.DeletedDate(">=") = value
         Return Me.ListAsDataTable(filterArgs)
 
     End Function
@@ -1214,7 +1214,7 @@ Public Class CustomerMobileProduct
     Public Function ListAsCustomerMobileProductsByDeletedDate(ByVal value As Date) As List(Of CustomerMobileProduct)
 
         Dim filterArgs As New FilterArguments
-        filterArgs.DeletedDate(">=") = CDate(value)
+        filterArgs.DeletedDate(">=") = value
         Return Me.ListAsCustomerMobileProducts(filterArgs)
 
     End Function
@@ -1222,7 +1222,7 @@ Public Class CustomerMobileProduct
     Public Function FetchListForComboControlByDeletedDate(ByVal value As Date) As DataTable
 
         Dim filterArgs As New FilterArguments
-        filterArgs.DeletedDate(">=") = CDate(value)
+        filterArgs.DeletedDate(">=") = value
         Return Me.FetchListForComboControl(filterArgs)
 
     End Function
@@ -1249,7 +1249,7 @@ Public Class CustomerMobileProduct
     Public Function RecordCountByDeletedDate(ByVal value As Date) As Integer
 
         Dim filterArgs As New FilterArguments
-        filterArgs.DeletedDate(">=") = CDate(value)
+        filterArgs.DeletedDate(">=") = value
         Return RecordCount(filterArgs)
 
     End Function

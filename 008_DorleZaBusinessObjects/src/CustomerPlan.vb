@@ -1194,7 +1194,7 @@ Public Class CustomerPlan
                 myDataSet = mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
             Case Else
                 ' No fetch names are defined for local clients, so every call on that path throws.
-                Select Case CStr(fetchName)
+                Select Case fetchName
                     Case Else
                         Throw New SystemException("FetchName = " & fetchName & " is not supported for " & Me.GetType().Name)
                 End Select
@@ -1224,7 +1224,7 @@ Public Class CustomerPlan
             Case ISystemArguments.ClientTypeIndex.WebAPI, ISystemArguments.ClientTypeIndex.InternetAPI
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
             Case Else
-                Select Case CStr(fetchName)
+                Select Case fetchName
                     Case Else
                         errMsg = "FetchName = " & fetchName & " is not supported for " & Me.GetType().Name
                         Return False

@@ -1213,25 +1213,25 @@ Public Class DefaultTransportCost
     Public Function RecordCountByTransportCompanyId(ByVal value As Integer, ByVal deletedDate As DateTime) As Integer
         Dim filterArgs As New FilterArguments
         filterArgs.DeletedDate(">=") = deletedDate
-        filterArgs.TransportCompanyId("=") = CInt(value)
+        filterArgs.TransportCompanyId("=") = value
         Return RecordCount(filterArgs)
     End Function
     Public Function RecordCountBySourceFacilityId(ByVal value As Integer, ByVal deletedDate As DateTime) As Integer
         Dim filterArgs As New FilterArguments
         filterArgs.DeletedDate(">=") = deletedDate
-        filterArgs.SourceFacilityId("=") = CInt(value)
+        filterArgs.SourceFacilityId("=") = value
         Return RecordCount(filterArgs)
     End Function
     Public Function RecordCountByDestinationFacilityId(ByVal value As Integer, ByVal deletedDate As DateTime) As Integer
         Dim filterArgs As New FilterArguments
         filterArgs.DeletedDate(">=") = deletedDate
-        filterArgs.DestinationFacilityId("=") = CInt(value)
+        filterArgs.DestinationFacilityId("=") = value
         Return RecordCount(filterArgs)
     End Function
     Public Function RecordCountByCustomerId(ByVal value As Integer, ByVal deletedDate As DateTime) As Integer
         Dim filterArgs As New FilterArguments
         filterArgs.DeletedDate(">=") = deletedDate
-        filterArgs.CustomerId("=") = CInt(value)
+        filterArgs.CustomerId("=") = value
         Return RecordCount(filterArgs)
     End Function
     Public Function RecordCountByDeletedDate(ByVal value As DateTime) As Integer

@@ -799,12 +799,12 @@ Required(ErrorMessage:="Pallet is required"), _
 
     Public Function DeleteRecordsByDespatchId(ByVal value As Integer, ByVal bBroadCastEvents As Boolean, ByVal bIgnoreWarnings As Boolean) As IMethodResult
         Dim myfilterArguments As FilterArguments = GetDeleteFilterArguments()
-        myfilterArguments.DespatchId = CInt(value)
+        myfilterArguments.DespatchId = value
         Return DeleteRecordsByFilterArguments(CType(myfilterArguments, IFilterArguments), bBroadCastEvents, bIgnoreWarnings)
     End Function
     Public Function DeleteRecordsByPalletId(ByVal value As Integer, ByVal bBroadCastEvents As Boolean, ByVal bIgnoreWarnings As Boolean) As IMethodResult
         Dim myfilterArguments As FilterArguments = GetDeleteFilterArguments()
-        myfilterArguments.PalletId = CInt(value)
+        myfilterArguments.PalletId = value
         Return DeleteRecordsByFilterArguments(CType(myfilterArguments, IFilterArguments), bBroadCastEvents, bIgnoreWarnings)
     End Function
 #End Region
@@ -1058,7 +1058,7 @@ Required(ErrorMessage:="Pallet is required"), _
             ' Returns links with a DeletedDate on or after the given date. An earlier cut-off
             ' widens the set to include links soft-deleted since then.
             .DeletedDate(">=") = deletedDate
-            .DespatchId = CInt(value)
+            .DespatchId = value
             Return DespatchAllocatePallets(myfilterArguments)
         End With
     End Function
@@ -1066,7 +1066,7 @@ Required(ErrorMessage:="Pallet is required"), _
         Dim myfilterArguments As New FilterArguments
         With myfilterArguments
             .DeletedDate(">=") = deletedDate
-            .DespatchId = CInt(value)
+            .DespatchId = value
             Return ListAsDataTable(myfilterArguments)
         End With
     End Function
@@ -1074,7 +1074,7 @@ Required(ErrorMessage:="Pallet is required"), _
         Dim myfilterArguments As New FilterArguments
         With myfilterArguments
             .DeletedDate(">=") = deletedDate
-            .DespatchId = CInt(value)
+            .DespatchId = value
             Return ListAsDespatchAllocatePallets(myfilterArguments)
         End With
     End Function
@@ -1082,7 +1082,7 @@ Required(ErrorMessage:="Pallet is required"), _
         Dim myfilterArguments As New FilterArguments
         With myfilterArguments
             .DeletedDate(">=") = deletedDate
-            .DespatchId = CInt(value)
+            .DespatchId = value
             Return FetchListForComboControl(myfilterArguments)
         End With
     End Function
@@ -1093,7 +1093,7 @@ Required(ErrorMessage:="Pallet is required"), _
         Dim myfilterArguments As New FilterArguments
         With myfilterArguments
             .DeletedDate(">=") = deletedDate
-            .PalletId = CInt(value)
+            .PalletId = value
             Return DespatchAllocatePallets(myfilterArguments)
         End With
     End Function
@@ -1101,7 +1101,7 @@ Required(ErrorMessage:="Pallet is required"), _
         Dim myfilterArguments As New FilterArguments
         With myfilterArguments
             .DeletedDate(">=") = deletedDate
-            .PalletId = CInt(value)
+            .PalletId = value
             Return ListAsDataTable(myfilterArguments)
         End With
     End Function
@@ -1109,7 +1109,7 @@ Required(ErrorMessage:="Pallet is required"), _
         Dim myfilterArguments As New FilterArguments
         With myfilterArguments
             .DeletedDate(">=") = deletedDate
-            .PalletId = CInt(value)
+            .PalletId = value
             Return ListAsDespatchAllocatePallets(myfilterArguments)
         End With
     End Function
@@ -1117,7 +1117,7 @@ Required(ErrorMessage:="Pallet is required"), _
         Dim myfilterArguments As New FilterArguments
         With myfilterArguments
             .DeletedDate(">=") = deletedDate
-            .PalletId = CInt(value)
+            .PalletId = value
             Return FetchListForComboControl(myfilterArguments)
         End With
     End Function
@@ -1162,7 +1162,7 @@ Required(ErrorMessage:="Pallet is required"), _
         With myfilterArguments
             ' Counts only links with a DeletedDate on or after the given date for this despatch.
             .DeletedDate(">=") = deletedDate
-            .DespatchId = CInt(value)
+            .DespatchId = value
             Return RecordCount(myfilterArguments)
         End With
     End Function
@@ -1171,7 +1171,7 @@ Required(ErrorMessage:="Pallet is required"), _
         With myfilterArguments
             ' Counts only links with a DeletedDate on or after the given date for this pallet.
             .DeletedDate(">=") = deletedDate
-            .PalletId = CInt(value)
+            .PalletId = value
             Return RecordCount(myfilterArguments)
         End With
     End Function

@@ -1314,52 +1314,52 @@ Imports System.Linq.Expressions
     Public Function DespatchProductSummaryPackrunsByDespatchProductSummaryId(ByVal value As Long, ByVal deletedDate As DateTime) As IQueryable(Of DespatchProductSummaryPackrun)
         Dim fA As New FilterArguments()
         fA.DeletedDate(">=") = deletedDate
-        fA.DespatchProductSummaryId() = CLng(value)
+        fA.DespatchProductSummaryId() = value
         Return DespatchProductSummaryPackruns(fA)
     End Function
     Public Function ListAsDataTableByDespatchProductSummaryId(ByVal value As Long, ByVal deletedDate As DateTime) As DataTable
         Dim fA As New FilterArguments()
         fA.DeletedDate(">=") = deletedDate
-        fA.DespatchProductSummaryId() = CLng(value)
+        fA.DespatchProductSummaryId() = value
         Return ListAsDataTable(fA)
     End Function
     Public Function ListAsDespatchProductSummaryPackrunsByDespatchProductSummaryId(ByVal value As Long, ByVal deletedDate As DateTime) As List(Of DespatchProductSummaryPackrun)
         Dim fA As New FilterArguments()
         fA.DeletedDate(">=") = deletedDate
-        fA.DespatchProductSummaryId() = CLng(value)
+        fA.DespatchProductSummaryId() = value
         Return ListAsDespatchProductSummaryPackruns(fA)
     End Function
 
     Public Function FetchListForComboControlByDespatchProductSummaryId(ByVal value As Long, ByVal deletedDate As DateTime) As DataTable
         Dim fA As New FilterArguments()
         fA.DeletedDate(">=") = deletedDate
-        fA.DespatchProductSummaryId() = CLng(value)
+        fA.DespatchProductSummaryId() = value
         Return FetchListForComboControl(fA)
     End Function
 
     Public Function DespatchProductSummaryPackrunsByPackrunId(ByVal value As Integer, ByVal deletedDate As DateTime) As IQueryable(Of DespatchProductSummaryPackrun)
         Dim fA As New FilterArguments()
         fA.DeletedDate(">=") = deletedDate
-        fA.PackrunId() = CInt(value)
+        fA.PackrunId() = value
         Return DespatchProductSummaryPackruns(fA)
     End Function
     Public Function ListAsDataTableByPackrunId(ByVal value As Integer, ByVal deletedDate As DateTime) As DataTable
         Dim fA As New FilterArguments()
         fA.DeletedDate(">=") = deletedDate
-        fA.PackrunId() = CInt(value)
+        fA.PackrunId() = value
         Return ListAsDataTable(fA)
     End Function
     Public Function ListAsDespatchProductSummaryPackrunsByPackrunId(ByVal value As Integer, ByVal deletedDate As DateTime) As List(Of DespatchProductSummaryPackrun)
         Dim fA As New FilterArguments()
         fA.DeletedDate(">=") = deletedDate
-        fA.PackrunId() = CInt(value)
+        fA.PackrunId() = value
         Return ListAsDespatchProductSummaryPackruns(fA)
     End Function
 
     Public Function FetchListForComboControlByPackrunId(ByVal value As Integer, ByVal deletedDate As DateTime) As DataTable
         Dim fA As New FilterArguments()
         fA.DeletedDate(">=") = deletedDate
-        fA.PackrunId() = CInt(value)
+        fA.PackrunId() = value
         Return FetchListForComboControl(fA)
     End Function
 #End Region
@@ -1398,13 +1398,13 @@ Imports System.Linq.Expressions
     Public Function RecordCountByDespatchProductSummaryId(ByVal value As Long, ByVal deletedDate As DateTime) As Integer
         Dim fA As New FilterArguments()
         fA.DeletedDate(">=") = deletedDate
-        fA.DespatchProductSummaryId() = CLng(value)
+        fA.DespatchProductSummaryId() = value
         Return RecordCount(fA)
     End Function
     Public Function RecordCountByPackrunId(ByVal value As Integer, ByVal deletedDate As DateTime) As Integer
         Dim fA As New FilterArguments()
         fA.DeletedDate(">=") = deletedDate
-        fA.PackrunId() = CInt(value)
+        fA.PackrunId() = value
         Return RecordCount(fA)
     End Function
     Public Function RecordCountByDeletedDate(ByVal value As Date) As Integer

@@ -455,7 +455,7 @@ Public Class DocType
                 parentIdAsInt = CInt(parentId)
 
                 filterArgs = New DocType.FilterArguments
-                With DirectCast(filterArgs, DocType.FilterArguments) 'Use local filter
+                With filterArgs 'Use local filter
 
                     'Items which are checked may only exist once so we must first check for existance and insert only if it does not exists
                     For index = 0 To checkedValues.Length - 1
@@ -736,7 +736,7 @@ Public Class DocType
 
                     'Delete Primary and All Dependent Records
                     filterArgs = New DocType.FilterArguments
-                    With DirectCast(filterArgs, DocType.FilterArguments) 'Use local filter
+                    With filterArgs 'Use local filter
 
                         .ClearFilterParameters() 'Add filter parameters
                         .Id("=") = CInt(value)

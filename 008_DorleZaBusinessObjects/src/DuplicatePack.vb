@@ -255,7 +255,7 @@ RadListFilter(True, 0)>
             Return CDate(mDataRow.Item("OriginalPackHarvestDate"))
         End Get
         Set(ByVal Value As Date)
-            mDataRow.Item("OriginalPackHarvestDate") = CType(Value, Date)
+            mDataRow.Item("OriginalPackHarvestDate") = Value
         End Set
     End Property
 
@@ -304,7 +304,7 @@ RadListFilter(True, 0)>
             Return CDate(mDataRow.Item("DuplicatePackHarvestDate"))
         End Get
         Set(ByVal Value As Date)
-            mDataRow.Item("DuplicatePackHarvestDate") = CType(Value, Date)
+            mDataRow.Item("DuplicatePackHarvestDate") = Value
         End Set
     End Property
 
@@ -329,7 +329,7 @@ RadListFilter(True, 0)>
             Return CInt(mDataRow.Item("OriginalPickerId"))
         End Get
         Set(ByVal Value As Integer)
-            mDataRow.Item("OriginalPickerId") = CInt(Value)
+            mDataRow.Item("OriginalPickerId") = Value
         End Set
     End Property
 
@@ -402,7 +402,7 @@ RadListFilter(True, 0)>
             ' Any date other than EmptyDateValue marks the record deleted. Writing a real date
             ' soft-deletes the record, and writing EmptyDateValue reactivates it.
             Me.RecordIsDeleted = Value <> Torvovia.Interfaces.Constants.EmptyDateValue
-            mDataRow.Item("DeletedDate") = CType(Value, Date)
+            mDataRow.Item("DeletedDate") = Value
         End Set
     End Property
 

@@ -1084,7 +1084,7 @@ Public Class EdiDeliveryMethodType
                 ' A Nothing filterArgs throws NullReferenceException here, whereas FetchList
                 ' accepts Nothing. In Visual Basic, Nothing compares equal to "", so a Nothing
                 ' OptionalStringArgument takes the list branch.
-                Dim fetchName As String = CType(filterArgs, Torvovia.Interfaces.IFilterArguments).OptionalStringArgument
+                Dim fetchName As String = filterArgs.OptionalStringArgument
                 Select Case fetchName
                     Case "" ' Performs a list
                         sqlSelect = LIST_SQL
@@ -1128,7 +1128,7 @@ Public Class EdiDeliveryMethodType
 
         ' Unlike ListAsDataTable, there is no client-type branch, so the SQL is always built
         ' here. The columns are aliased to ID and Description, which combo bindings rely on.
-        Select Case CType(filterArgs, Torvovia.Interfaces.IFilterArguments).OptionalStringArgument
+        Select Case filterArgs.OptionalStringArgument
 
             Case ""
                 sqlGroupBy = ""
@@ -1178,7 +1178,7 @@ Public Class EdiDeliveryMethodType
         Dim sqlSelect As String
         Dim sqlGroupBy As String
 
-        Select Case CType(filterArgs, Torvovia.Interfaces.IFilterArguments).OptionalStringArgument
+        Select Case filterArgs.OptionalStringArgument
 
             Case ""
                 sqlSelect = "SELECT " & _

@@ -458,7 +458,7 @@ Imports DorleZa.FreshPlatformApiCommunication.FreshPlatformApiEnums
     ''' </summary>
     Public Function OpenRecordByTransportCompanyIdFacilityIdDeliveryRegionId(ByVal transportCompanyId As Integer, ByVal facilityId As Integer, ByVal deliveryRegionId As Integer) As Torvovia.Interfaces.IMethodResult
         Dim filterArgs As New FreightTimes.FilterArguments
-        With CType(filterArgs, FreightTimes.FilterArguments)
+        With filterArgs
             .ClearFilterParameters()
             .TransportCompanyId("=") = transportCompanyId
             .FacilityId("=") = facilityId
@@ -469,7 +469,7 @@ Imports DorleZa.FreshPlatformApiCommunication.FreshPlatformApiEnums
 
     Public Function RecordExistsForTransportCompanyIdFacilityIdDeliveryRegionId(ByVal transportCompanyId As Integer, ByVal facilityId As Integer, ByVal deliveryRegionId As Integer) As Boolean
         Dim filterArgs As New FreightTimes.FilterArguments
-        With CType(filterArgs, FreightTimes.FilterArguments)
+        With filterArgs
             .ClearFilterParameters()
             .TransportCompanyId("=") = transportCompanyId
             .FacilityId("=") = facilityId

@@ -1232,7 +1232,7 @@ Imports System.Runtime.Serialization
 				Return GetFilterValue(TABLE_NAME, "FunctionalityId", CInt(0))
 			End Get
 			Set(ByVal value As Integer)
-				SetFilter(TABLE_NAME, "FunctionalityId", System.Data.DbType.Int32, CInt(value), arithOperator)
+				SetFilter(TABLE_NAME, "FunctionalityId", System.Data.DbType.Int32, value, arithOperator)
 			End Set
 		End Property
 
@@ -1250,7 +1250,7 @@ Imports System.Runtime.Serialization
 				Return GetFilterValue(TABLE_NAME, "DeletedDate", Date.MinValue)
 			End Get
 			Set(ByVal value As Date)
-				SetFilter(TABLE_NAME, "DeletedDate", System.Data.DbType.DateTime, CType(value, Date), arithOperator)
+				SetFilter(TABLE_NAME, "DeletedDate", System.Data.DbType.DateTime, value, arithOperator)
 			End Set
 		End Property
 
@@ -1263,7 +1263,7 @@ Imports System.Runtime.Serialization
 				Return GetFilterValue(TABLE_NAME, "CreatedDateTime", Date.MinValue)
 			End Get
 			Set(ByVal value As Date)
-				SetFilter(TABLE_NAME, "CreatedDateTime", System.Data.DbType.DateTime, CType(value, Date), arithOperator)
+				SetFilter(TABLE_NAME, "CreatedDateTime", System.Data.DbType.DateTime, value, arithOperator)
 			End Set
 		End Property
 

@@ -982,7 +982,7 @@ Public Class GardeLinApiConnectionSohCharacteristic
 
         ' Failures here throw InvalidOperationException rather than returning a result, unlike the
         ' other save paths.
-        res = CType(fnorg, GardeLinApiConnectionSohCharacteristic).SaveRecord()
+        res = fnorg.SaveRecord()
         If (res.Result <> MethodResultStatus.Ok) Then Throw New InvalidOperationException(res.ErrorMessage)
 
         ' Children are matched from one minute before the parent's DeletedDate. For example, a

@@ -794,13 +794,13 @@ Public Class AccountingBranch
         ' Type 1 is ProductAccount, and its code must be exactly 5 characters. The setter has
         ' already trimmed the code, so surrounding spaces do not count. An empty code fails
         ' both this rule and the required check, so two messages are reported.
-        If enforceCodeLength AndAlso AccountingCodeTypeId = 1 AndAlso AccountingBranchCode.Length <> 5 Then
+        If enforceCodeLength AndAlso AccountingCodeTypeId = AccountingCodeTypeIndex.ProductAccount AndAlso AccountingBranchCode.Length <> 5 Then
             results.Add(New ValidateRecordResult(FieldNames.AccountingBranchCode, "Code must be 5 characters when Code Type is Product Account"))
         End If
 
         ' Type 2 is ProductSubAccount, and its code must be exactly 10 characters. That is
         ' also the StringLength limit on the property.
-        If enforceCodeLength AndAlso AccountingCodeTypeId = 2 AndAlso AccountingBranchCode.Length <> 10 Then
+        If enforceCodeLength AndAlso AccountingCodeTypeId = AccountingCodeTypeIndex.ProductSubAccount AndAlso AccountingBranchCode.Length <> 10 Then
             results.Add(New ValidateRecordResult(FieldNames.AccountingBranchCode, "Code must be 10 characters when Code Type is Product Sub Account"))
         End If
 

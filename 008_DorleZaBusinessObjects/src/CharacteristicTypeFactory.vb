@@ -6,8 +6,8 @@ Public Class CharacteristicTypeFactory
         Me._assembly = Reflection.Assembly.GetAssembly(GetType(CharacteristicTypeFactory))
     End Sub
     Public Function CreateCharacteristicInstance(charId As Integer) As ICharacteristicType
-        ' Type 2 is created from a fixed class name, not from its enum name.
-        If charId = 2 Then
+        ' GrowerMarketer is created from a fixed class name, not from its enum name.
+        If charId = CharacteristicType.CharacteristicTypeIndex.GrowerMarketer Then
             Return DirectCast(Me._assembly.CreateInstance(String.Format("DorleZa.BusinessObjects.Marketer")), ICharacteristicType)
         Else
             ' Other ids resolve by enum name; an id with no enum member becomes a number, so

@@ -1219,10 +1219,10 @@ Partial Public Class CreditNote
 			ObjInvoiceApproval.EnforceDelete = EnforceDelete
 			Dim filterargs As New InvoiceApproval.FilterArguments
 			With filterargs
-				' Approvals are matched on invoice type 2 and this note's ID. ID is read from
+				' Approvals are matched on the credit note invoice type and this note's ID. ID is read from
 				' the loaded record, not from the value argument, so the note must be opened
 				' first, as DeleteRecord does.
-				.InvoiceTypeId("=") = 2
+				.InvoiceTypeId("=") = InvoiceType.InvoiceTypeIndex.CreditNote
 				.InvoiceId("=") = ID
 				result = ObjInvoiceApproval.BulkDeleteRecordsByFilterArguments(filterargs, EnforceDelete)
 				If Not result.Result = IMethodResult.MethodResultStatus.Successful Then Return result
@@ -1965,9 +1965,9 @@ Partial Public Class CreditNote
 		If Me.CreditTypeId = Nothing Then _
 		errors.Add(New ValidateRecordResult("CreditTypeID", "Credit Type must be specified."))
 
-		' Entity address and facility are required only for credit type 1, and not when
+		' Entity address and facility are required only for stock return credits, and not when
 		' ForMultiOrder is set.
-		If Not ForMultiOrder And Me.CreditTypeId = 1 Then
+		If Not ForMultiOrder And Me.CreditTypeId = CreditType.CreditTypeIndex.StockReturn Then
 			If Me.EntityAddressId <= 0 Then _
 			errors.Add(New ValidateRecordResult("EntityAddressId", "Entity Address must be specified."))
 

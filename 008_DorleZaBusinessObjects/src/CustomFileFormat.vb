@@ -2318,20 +2318,20 @@ Public Class CustomFileFormat
         If CustomFileFormatTypeId = 0 Then
             myResults.Add(New ValidateRecordResult(FieldNames.CustomFileFormatTypeId, "Type must be specified."))
         End If
-        If CustomFileFormatTypeId = 2 Then
+        If CustomFileFormatTypeId = CustomFileFormatType.CustomFileFormatTypeIndex.Export Then
             If CustomFileFormatExportSourceId <= 0 Then
                 myResults.Add(New ValidateRecordResult(FieldNames.CustomFileFormatExportSourceId, "Source Data must be specified."))
             End If
             ' The sheet name is required only for a format with no primary file (-1) whose
-            ' CustomFileFormatFileTypeId is 2. Child files do not need a sheet name of their
+            ' file type is Excel. Child files do not need a sheet name of their
             ' own.
-            If PrimaryFileId = -1 AndAlso CustomFileFormatFileTypeId = 2 AndAlso String.IsNullOrEmpty(ExcelSheetName) Then
+            If PrimaryFileId = -1 AndAlso CustomFileFormatFileTypeId = CustomFileFormatFileType.CustomFileFormatFileTypeIndex.Excel AndAlso String.IsNullOrEmpty(ExcelSheetName) Then
                 myResults.Add(New ValidateRecordResult(FieldNames.ExcelSheetName, "The Excel Sheet Name must be specified."))
             End If
         End If
         ' Uses <= 0 rather than = 0 because the column default is -1, so an importer that was
         ' never chosen is still caught.
-        If CustomFileFormatTypeId = 1 AndAlso CustomFileFormatImportMethodId <= 0 Then
+        If CustomFileFormatTypeId = CustomFileFormatType.CustomFileFormatTypeIndex.Import AndAlso CustomFileFormatImportMethodId <= 0 Then
             myResults.Add(New ValidateRecordResult(FieldNames.CustomFileFormatImportMethodId, "Importer must be specified."))
         End If
         Return myResults

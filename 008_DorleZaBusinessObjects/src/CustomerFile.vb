@@ -1252,9 +1252,9 @@ Public Class CustomerFile
     Public Function ListAsCustomerFilesByOrderId(ByVal value As Integer, ByVal deletedDate As Date) As List(Of CustomerFile)
         Dim objFilterArgs As New CustomerFile.FilterArguments()
         objFilterArgs.DeletedDate(">=") = deletedDate
-        ' Type 2 is the one whose ObjectId FetchList joins to dbo.[Order], so value is an order
+        ' Order files are the ones whose ObjectId FetchList joins to dbo.[Order], so value is an order
         ' id.
-        objFilterArgs.FileObjectTypeId = 2
+        objFilterArgs.FileObjectTypeId = FileObjectType.FileObjectTypeIndex.Order
         objFilterArgs.ObjectId = value
         Return ListAsCustomerFiles(objFilterArgs)
     End Function

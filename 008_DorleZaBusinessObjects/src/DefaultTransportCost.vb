@@ -1329,7 +1329,7 @@ Public Class DefaultTransportCost
             ' DestinationFacilityId. The other location is not filtered at all. For example,
             ' orderTypeId 1 with source 5, customer 12 and company 3 matches any record holding
             ' those three values, whatever its DestinationFacilityId.
-            If orderTypeId = 1 Then .CustomerId("=") = customerId Else .DestinationFacilityId("=") = destinationFacilityId
+            If orderTypeId = OrderType.OrderTypeIndex.Sale Then .CustomerId("=") = customerId Else .DestinationFacilityId("=") = destinationFacilityId
             .SourceFacilityId("=") = sourceFacilityId
             .TransportCompanyId("=") = transportCompanyId
         End With

@@ -235,12 +235,12 @@ Partial Public Class Despatch
         Dim reg As AppRegistryWraper = Registry.AppReg(mSysArgs, trans)
         ' Transfer orders (OrderTypeId 2) can skip strict validation through the registry
         ' setting, as can any order whose caller passes overrideStrictMode.
-        overrideStrictMode = overrideStrictMode OrElse (reg.OverrideStrictDespatchModeForTransfers AndAlso currentDespatch.Order.OrderTypeId = 2)
+        overrideStrictMode = overrideStrictMode OrElse (reg.OverrideStrictDespatchModeForTransfers AndAlso currentDespatch.Order.OrderTypeId = OrderType.OrderTypeIndex.Transfer)
         Dim facility = currentDespatch.Order.Facility
         ' For transfer orders this runs after the registry and caller flags and replaces them
         ' outright, so a facility with StrictTransferValidation False turns strict mode back
         ' on even when the caller asked to override it.
-        If facility.SpecifyTransferValidation AndAlso currentDespatch.Order.OrderTypeId = 2 Then
+        If facility.SpecifyTransferValidation AndAlso currentDespatch.Order.OrderTypeId = OrderType.OrderTypeIndex.Transfer Then
             overrideStrictMode = facility.StrictTransferValidation
         End If
         facility = Nothing

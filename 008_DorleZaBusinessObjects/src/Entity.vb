@@ -2359,10 +2359,10 @@ Public Class Entity
         ' Communications are read once into coms, because each read of EntityCommunications
         ' runs a new query.
         Dim coms = EntityCommunications
-        Dim lstOfComs = From e In coms Where e.EntityCommunicationTypeId = 1 OrElse e.EntityCommunicationTypeId = 3
+        Dim lstOfComs = From e In coms Where e.EntityCommunicationTypeId = EntityCommunicationType.EntityCommunicationTypeIndex.Phone OrElse e.EntityCommunicationTypeId = EntityCommunicationType.EntityCommunicationTypeIndex.Mobile
 
         If lstOfComs IsNot Nothing AndAlso lstOfComs.Count > 0 Then
-            ' Communication types 1 and 3 fill Phone1 to Phone3 in list order, and any beyond
+            ' Phone and Mobile communications fill Phone1 to Phone3 in list order, and any beyond
             ' the third are ignored.
             For i As Integer = 0 To lstOfComs.Count - 1
                 Select Case i
@@ -2376,8 +2376,8 @@ Public Class Entity
             Next
         End If
 
-        ' Only the first communication of type 2 is used as the fax.
-        Dim fax = (From e In coms Where e.EntityCommunicationTypeId = 2).FirstOrDefault
+        ' Only the first Fax communication is used as the fax.
+        Dim fax = (From e In coms Where e.EntityCommunicationTypeId = EntityCommunicationType.EntityCommunicationTypeIndex.Fax).FirstOrDefault
         ' A communication with ID 0 or less is ignored.
         If fax IsNot Nothing AndAlso CInt(fax.ID) > 0 Then
             o.Fax = fax.Detail

@@ -139,7 +139,7 @@ Public Class ExternalPackScanWorker
             RaiseEvent ExternalPackScanError(scannedPack.PackNumber, "Unable to find pack record", Now)
           ElseIf pack.PalletId = -1 Then
             RaiseEvent ExternalPackScanError(scannedPack.PackNumber, "Pack is not palletised", Now)
-          ElseIf pack.PackStatusId = 7 Then
+          ElseIf pack.PackStatusId = PackStatus.PackStatusIndex.Tipped Then
             RaiseEvent ExternalPackScanError(scannedPack.PackNumber, "Pack has already been tipped on Pallet " & pack.Pallet.LookupField, Now)
           Else
             RaiseEvent ExternalPackScanError(scannedPack.PackNumber, "Pack does not belong to Pallet " & palletNumber & ". It belongs to pallet " & pack.Pallet.LookupField, Now)
@@ -150,10 +150,10 @@ Public Class ExternalPackScanWorker
           If Not palletPack.IsTimeStampCurrent Then
             palletPack.OpenRecord(palletPack.ID)
           End If
-          If palletPack.PackStatusId = 7 Then
+          If palletPack.PackStatusId = PackStatus.PackStatusIndex.Tipped Then
             RaiseEvent ExternalPackScanError(palletPack.LookupField, "Pack has already been tipped", Now)
           Else
-            palletPack.PackStatusId = 7
+            palletPack.PackStatusId = PackStatus.PackStatusIndex.Tipped
             ' The stored weight is net: the scanned weight less the handling unit tare. For
             ' example, a scan of 12.5 with a tare of 0.5 stores 12.0.
             palletPack.Weight = scannedPack.Weight - palletPack.Product.HandlingUnit.TareWeight

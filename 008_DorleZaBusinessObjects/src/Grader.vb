@@ -2176,15 +2176,15 @@ Public Class Grader : Inherits BaseBusinessClass
         Dim packJobObject As New PackJob(sysArgs)
 
         Try
-            ' Packruns with status 1 that started before today are set to status 2 before
+            ' Current packruns that started before today are set to Completed before
             ' anything new is created. The day boundaries come from this machine's clock
             ' (Now), not the server date.
             packrunFilter.StartDateTime("<") = Now.StartOfDay()
             packrunFilter.DeletedDate(">=") = Now
-            packrunFilter.PackrunStatusId("=") = 1
+            packrunFilter.PackrunStatusId("=") = PackrunStatus.PackrunStatusIndex.Current
 
             For Each openPackrun As Packrun In packrunObject.ListAsPackruns(packrunFilter)
-                openPackrun.PackrunStatusId = 2
+                openPackrun.PackrunStatusId = PackrunStatus.PackrunStatusIndex.Completed
                 res = openPackrun.SaveRecord()
                 ' A single failed status save throws. The catch below turns it into the
                 ' method's result, so no new packruns are created on that run.

@@ -800,8 +800,8 @@ Public Class CommsMethod
       Case Else
         'Default to internal conditions.
         Dim itemText As String = Me.ClassNameAsWords
-        Dim lenghtError As Integer = Len(result.ErrorMessage)
-        If lenghtError > 0 Then
+        Dim errorLength As Integer = Len(result.ErrorMessage)
+        If errorLength > 0 Then
           Return result
         ElseIf ignoreWarnings Then
           Return New MethodResult(IMethodResult.MethodResultStatus.Successful)

@@ -812,11 +812,11 @@ Partial Public Class CreditNote
 				Try
 
 					Dim dbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
-					Dim rowsEffected = Torvovia.Core.Data.ExecuteNonQuery(mSysArgs, mDbTransaction, dbCommand)
+					Dim rowsAffected = Torvovia.Core.Data.ExecuteNonQuery(mSysArgs, mDbTransaction, dbCommand)
 					' The update's WHERE includes the stamp, so 0 rows means the row changed
 					' since it was read, or no longer exists. The caller must reopen the
 					' record, and nothing after this point runs.
-					If rowsEffected = 0 Then
+					If rowsAffected = 0 Then
 						ReOpenRequired = True
 						Return New MethodResult(IMethodResult.MethodResultStatus.ConcurrencyError)
 					End If

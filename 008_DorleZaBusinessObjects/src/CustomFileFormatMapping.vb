@@ -1288,12 +1288,12 @@ Public Class [CustomFileFormatMapping]
 		' works with a SQL Server database; any other command type fails the cast. On insert it is
 		' output only. On update it is InputOutput: the old value feeds the WHERE clause and the
 		' new value comes back from the trailing SELECT.
-		Dim timestampParamter As SqlParameter = CType(myDbCommand, SqlCommand).Parameters.Add("@ConcurTimeStamp", SqlDbType.Binary, 14)
+		Dim timestampParameter As SqlParameter = CType(myDbCommand, SqlCommand).Parameters.Add("@ConcurTimeStamp", SqlDbType.Binary, 14)
 		If bIsInsert = True Then
-			timestampParamter.Direction = ParameterDirection.Output
+			timestampParameter.Direction = ParameterDirection.Output
 		Else
-			timestampParamter.Direction = ParameterDirection.InputOutput
-			timestampParamter.Value = ConcurTimeStamp
+			timestampParameter.Direction = ParameterDirection.InputOutput
+			timestampParameter.Value = ConcurTimeStamp
 		End If
 		myDb.AddOutParameter(myDbCommand, "ReturnId", DbType.Int32, 4)
 	End Sub

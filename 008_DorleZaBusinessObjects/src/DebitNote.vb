@@ -1376,7 +1376,7 @@ Partial Public Class DebitNote
     Public Overrides Function ListAsDataTable(filterArgs As IFilterArguments) As DataTable
 
         Dim formattedSql As String
-        Dim formattedOderBySQL As String
+        Dim formattedOrderBySQL As String
         Dim extraSelectColumns As String
         Dim formattedWhere As String
 
@@ -1400,14 +1400,14 @@ Partial Public Class DebitNote
                 Dim strSql As String = LIST_SQL
                 Dim strOrderBy As String = LIST_SQL_ORDER_BY
                 formattedSql = strSql
-                formattedOderBySQL = strOrderBy
+                formattedOrderBySQL = strOrderBy
                 extraSelectColumns = ""
             Case Else
                 Throw New NotImplementedException("filterArgs.OptionalStringArgument not supported.")
         End Select
 
         formattedWhere = CreateWhereFromArrayList(filterArgs)
-        Using comm As DbCommand = CreateCommand(mDb, mDbTransaction, filterArgs, formattedSql, formattedWhere, formattedOderBySQL, extraSelectColumns)
+        Using comm As DbCommand = CreateCommand(mDb, mDbTransaction, filterArgs, formattedSql, formattedWhere, formattedOrderBySQL, extraSelectColumns)
             Return ExecuteDataTable(mSysArgs, mDbTransaction, comm)
         End Using
 
@@ -1422,7 +1422,7 @@ Partial Public Class DebitNote
     Public Overrides Function FetchListForComboControl(filterArgs As IFilterArguments) As DataTable
 
         Dim formattedSql As String
-        Dim formattedOderBySQL As String
+        Dim formattedOrderBySQL As String
         Dim extraSelectColumns As String
         Dim formattedWhere As String
 
@@ -1432,11 +1432,11 @@ Partial Public Class DebitNote
 
             Case ""
                 extraSelectColumns = ""
-                formattedOderBySQL = ""
+                formattedOrderBySQL = ""
                 ' The combo list shows and sorts by DebitRef, while DisplayMember and the
                 ' plain list use ExportedFileName.
                 formattedSql = "SELECT  [dbo].[DebitNote].DebitNoteID As [ID], [dbo].[DebitNote].DebitRef AS [Debit Ref] FROM [dbo].[DebitNote]"
-                formattedOderBySQL = " ORDER BY [dbo].[DebitNote].DebitRef ASC"
+                formattedOrderBySQL = " ORDER BY [dbo].[DebitNote].DebitRef ASC"
 
             Case Else
                 Throw New NotImplementedException("filterArgs.OptionalStringArgument not supported.")
@@ -1444,7 +1444,7 @@ Partial Public Class DebitNote
 
         formattedWhere = CreateWhereFromArrayList(filterArgs)
 
-        Return FetchListForComboControl(filterArgs, formattedSql, formattedWhere, formattedOderBySQL, extraSelectColumns)
+        Return FetchListForComboControl(filterArgs, formattedSql, formattedWhere, formattedOrderBySQL, extraSelectColumns)
 
     End Function
 

@@ -795,8 +795,8 @@ Imports System.Data.Common
         Dim SQLOrderBy As String
         SQL = "SELECT  DespatchCostId, Cost, DespatchId, PackTypeId, DeletedDate, CreatedDateTime, ConcurTimeStamp" & " FROM [dbo].[DespatchCost]"
         SQLOrderBy = String.Empty
-        Using dbComand As DbCommand = CreateCommand(mDb, mDbTransaction, filterArgs, SQL, SQLOrderBy)
-            datTable = ExecuteDataTable(mSysArgs, mDbTransaction, dbComand)
+        Using myDbCommand As DbCommand = CreateCommand(mDb, mDbTransaction, filterArgs, SQL, SQLOrderBy)
+            datTable = ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
         End Using
         For Each row As DataRow In datTable.Rows
             Dim obj As New DespatchCost(mSysArgs, mDbTransaction)
@@ -944,8 +944,8 @@ Imports System.Data.Common
         SQL = "SELECT  DespatchCostId, Cost, DespatchId, PackTypeId, DeletedDate, CreatedDateTime, ConcurTimeStamp" & " FROM [dbo].[DespatchCost]"
         SQLOrderBy = String.Empty
 
-        Using dbComand As DbCommand = CreateCommand(mDb, mDbTransaction, filterArgs, SQL, SQLOrderBy)
-            datTable = ExecuteDataTable(mSysArgs, mDbTransaction, dbComand)
+        Using myDbCommand As DbCommand = CreateCommand(mDb, mDbTransaction, filterArgs, SQL, SQLOrderBy)
+            datTable = ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
         End Using
         For Each row As DataRow In datTable.Rows
             Dim obj As New DespatchCost(mSysArgs, mDbTransaction)

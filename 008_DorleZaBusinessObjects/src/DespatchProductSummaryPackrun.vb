@@ -1014,7 +1014,7 @@ Imports System.Linq.Expressions
             ' This passes a date one minute earlier than the stored DeletedDate to the
             ' children. For example, a record deleted at 10:30 passes 10:29, which gives a
             ' one-minute margin on the child comparison.
-            Dim orignalDeletedDate As DateTime = df.DeletedDate.AddMinutes(-1)
+            Dim originalDeletedDate As DateTime = df.DeletedDate.AddMinutes(-1)
             df.DeletedDate = Constants.EmptyDateValue
             ' The save goes through the normal concurrency check. That passes because df was
             ' opened just before with the current stamp.
@@ -1022,7 +1022,7 @@ Imports System.Linq.Expressions
             If mR.Result <> IMethodResult.MethodResultStatus.Successful Then
                 Throw New InvalidOperationException(mR.ErrorMessage)
             End If
-            ReActivateChildRecords(value, orignalDeletedDate)
+            ReActivateChildRecords(value, originalDeletedDate)
         End If
     End Sub
 

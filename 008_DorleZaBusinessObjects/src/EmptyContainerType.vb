@@ -1285,10 +1285,10 @@ Public Class EmptyContainerType
                           "ConcurTimeStamp" &
             " FROM [dbo].[EmptyContainerType]"
 
-        Dim sOrderSQDefault As String = String.Empty
+        Dim sOrderSQLDefault As String = String.Empty
 
         Dim datTable As DataTable
-        Using myCommand = Data.CreateCommand(mDb, mDbTransaction, filterArgs, sSQLDefault, sOrderSQDefault)
+        Using myCommand = Data.CreateCommand(mDb, mDbTransaction, filterArgs, sSQLDefault, sOrderSQLDefault)
             datTable = Data.ExecuteDataTable(mSysArgs, mDbTransaction, myCommand)
         End Using
 
@@ -1620,10 +1620,10 @@ Public Class EmptyContainerType
             " FROM [dbo].[EmptyContainerType]"
 
 
-        Dim sOrderSQDefault As String = String.Empty
+        Dim sOrderSQLDefault As String = String.Empty
 
         Dim datTable As DataTable
-        Using myCommand = Data.CreateCommand(mDb, mDbTransaction, filterArgs, sSQLDefault, sOrderSQDefault)
+        Using myCommand = Data.CreateCommand(mDb, mDbTransaction, filterArgs, sSQLDefault, sOrderSQLDefault)
             datTable = Data.ExecuteDataTable(mSysArgs, mDbTransaction, myCommand)
         End Using
 

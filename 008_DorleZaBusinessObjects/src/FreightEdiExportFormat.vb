@@ -604,7 +604,7 @@
 				Return methodResultWebService
 		End Select
         ' A parentId that cannot convert to Integer throws here, before any record is touched.
-        Dim paraentIdInt As Integer = CType(parentId, Integer)
+        Dim parentIdInt As Integer = CType(parentId, Integer)
         Dim f As New FreightEdiExportFormat.FilterArguments()
         With f
             Dim index As Integer

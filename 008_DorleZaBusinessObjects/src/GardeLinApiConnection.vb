@@ -570,7 +570,7 @@ End Function
                End If
                Return _methodResultSave
 		Case Else
-			Dim parentParrentId As Integer = CType(parentId, Integer)
+			Dim parentIdInt As Integer = CType(parentId, Integer)
                Dim filterArgs As New FilterArguments
                With filterArgs
                    For Each myItem As Integer In checkedValues

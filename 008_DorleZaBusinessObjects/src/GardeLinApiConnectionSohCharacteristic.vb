@@ -966,23 +966,23 @@ Public Class GardeLinApiConnectionSohCharacteristic
 
         ' Reactivation works on a separate instance, so this object's own row and state are left
         ' as they were.
-        Dim fnorg As GardeLinApiConnectionSohCharacteristic : fnorg = New GardeLinApiConnectionSohCharacteristic(mSysArgs, mDbTransaction)
+        Dim record As GardeLinApiConnectionSohCharacteristic : record = New GardeLinApiConnectionSohCharacteristic(mSysArgs, mDbTransaction)
 
         Dim res As IMethodResult
-        res = fnorg.OpenRecord(value)
+        res = record.OpenRecord(value)
         If (res.Result <> MethodResultStatus.Ok) Then Throw New InvalidOperationException(res.ErrorMessage)
 
         ' Important: To ensure all children are deleted, at the same time, set child records DeletedDate to equal this
         Dim dtDeletedDate As Date
 
         'Protect against a child even though edit is set to Protect
-        dtDeletedDate = fnorg.DeletedDate.AddMinutes(-1)
+        dtDeletedDate = record.DeletedDate.AddMinutes(-1)
 
-        fnorg.DeletedDate = Constants.EmptyDateValue
+        record.DeletedDate = Constants.EmptyDateValue
 
         ' Failures here throw InvalidOperationException rather than returning a result, unlike the
         ' other save paths.
-        res = fnorg.SaveRecord()
+        res = record.SaveRecord()
         If (res.Result <> MethodResultStatus.Ok) Then Throw New InvalidOperationException(res.ErrorMessage)
 
         ' Children are matched from one minute before the parent's DeletedDate. For example, a

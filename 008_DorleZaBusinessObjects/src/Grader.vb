@@ -1496,11 +1496,11 @@ Public Class Grader : Inherits BaseBusinessClass
 
         Dim records As New List(Of Grader)
         Dim sql As String = "SELECT  GraderId, GraderCode, GraderDescription, DeletedDate, CreatedDateTime, ConcurTimeStamp, PackActivationRequired, FacilityId, ShowOnEvdaniaBintip, CommsMethodId, IpAddress, Port, StayConnectedToPrinters, WorkstationName, RecurringPackrun, PackrunCreationFrequencyId, PlantingId, BatchId, GraderTemplateId, PackrunTypeId, EnableDistanceFilling, EnableWeightAtPackjob, AutoPopulateReferenceOnBinFilling FROM [dbo].[Grader]"
-        Dim oderByList As String = String.Empty
+        Dim orderByList As String = String.Empty
         Dim datTable As DataTable
 
 
-        Using myDbCommand As Common.DbCommand = Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, sql, oderByList)
+        Using myDbCommand As Common.DbCommand = Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, sql, orderByList)
             datTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
         End Using
 
@@ -1711,11 +1711,11 @@ Public Class Grader : Inherits BaseBusinessClass
 
         Dim records As New List(Of Grader)
         Dim sql As String = "SELECT  GraderId, GraderCode, GraderDescription, DeletedDate, CreatedDateTime, ConcurTimeStamp, PackActivationRequired, FacilityId, ShowOnEvdaniaBintip, CommsMethodId, IpAddress, Port, StayConnectedToPrinters, WorkstationName, RecurringPackrun, PackrunCreationFrequencyId, PlantingId, BatchId, GraderTemplateId, PackrunTypeId, EnableDistanceFilling, EnableWeightAtPackjob, AutoPopulateReferenceOnBinFilling FROM [dbo].[Grader]"
-        Dim oderByList As String = String.Empty
+        Dim orderByList As String = String.Empty
         Dim datTable As DataTable
 
 
-        Using myDbCommand As Common.DbCommand = Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, sql, oderByList)
+        Using myDbCommand As Common.DbCommand = Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, sql, orderByList)
             datTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
         End Using
 

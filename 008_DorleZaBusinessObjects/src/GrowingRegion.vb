@@ -716,15 +716,15 @@ Imports System.Data.SqlClient
                     Dim interClassName As String = Me.ClassNameAsWords
 
                     Dim interCnt As Integer
-                    Dim interilinkedPaymentPoolGrowingRegion As New PaymentPoolGrowingRegion(mSysArgs, mDbTransaction)
+                    Dim interlinkedPaymentPoolGrowingRegion As New PaymentPoolGrowingRegion(mSysArgs, mDbTransaction)
                     ' Counts use Date.Now, so links are counted as they stand on the client clock
                     ' at this moment.
-                    interCnt = interilinkedPaymentPoolGrowingRegion.RecordCountByGrowingRegionId(CInt(value), Date.Now)
-                    If interCnt > 0 Then errorResult.ErrorMessage &= interClassName & " is currently assigned to " & interCnt.ToString & " " & interilinkedPaymentPoolGrowingRegion.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
+                    interCnt = interlinkedPaymentPoolGrowingRegion.RecordCountByGrowingRegionId(CInt(value), Date.Now)
+                    If interCnt > 0 Then errorResult.ErrorMessage &= interClassName & " is currently assigned to " & interCnt.ToString & " " & interlinkedPaymentPoolGrowingRegion.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
 
-                    Dim interilinkedSupplier As New Supplier(mSysArgs, mDbTransaction)
-                    interCnt = interilinkedSupplier.RecordCountByGrowingRegionId(CInt(value), Date.Now)
-                    If interCnt > 0 Then errorResult.ErrorMessage &= interClassName & " is currently assigned to " & interCnt.ToString & " " & interilinkedSupplier.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
+                    Dim interlinkedSupplier As New Supplier(mSysArgs, mDbTransaction)
+                    interCnt = interlinkedSupplier.RecordCountByGrowingRegionId(CInt(value), Date.Now)
+                    If interCnt > 0 Then errorResult.ErrorMessage &= interClassName & " is currently assigned to " & interCnt.ToString & " " & interlinkedSupplier.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
 
 
                     ' Any linked record adds an error and blocks the delete. This method adds no

@@ -578,14 +578,14 @@ Public Class Batch
     Public Overrides Function SaveRecord(broadCastEvents As Boolean) As IMethodResult
 
         Dim mr As New MethodResult
-        Dim as1 As IObjectEvents.zalbeRexAction
+        Dim saveAction As IObjectEvents.zalbeRexAction
         Dim errors As List(Of IValidateRecordResult)
         Dim cmd As Common.DbCommand
 
         If mbIsNew Then
-            as1 = IObjectEvents.zalbeRexAction.Add
+            saveAction = IObjectEvents.zalbeRexAction.Add
         Else
-            as1 = IObjectEvents.zalbeRexAction.Update
+            saveAction = IObjectEvents.zalbeRexAction.Update
 
         End If
 
@@ -602,7 +602,7 @@ Public Class Batch
                     If broadCastEvents Then
                         'Broadcast action to all interested objects (Including local subscribers
                         'which are not supported when connecting by the service)
-                        Broadcast(as1, Me.ID)
+                        Broadcast(saveAction, Me.ID)
                     End If
 
                     mr2.Result = IMethodResult.MethodResultStatus.Success
@@ -657,13 +657,13 @@ Public Class Batch
                                     mDataRow(FieldNames.ConcurTimeStamp) = mDb.GetParameterValue(cmd, "ConcurTimeStamp")
                                 End If
 
-                                SaveRecordAudit(as1)
+                                SaveRecordAudit(saveAction)
 
                                 mDataRow.AcceptChanges()
 
                                 If broadCastEvents Then
                                     'Broadcast action to all interested objects
-                                    Broadcast(as1, Me.ID)
+                                    Broadcast(saveAction, Me.ID)
 
                                 End If
 

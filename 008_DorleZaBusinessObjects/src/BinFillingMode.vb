@@ -1027,9 +1027,9 @@ Public Property BinFillingModeDescription() As String
 
         For Each dr As DataRow In dt.Rows
             ' Each row gets its own instance, sharing the same system arguments and transaction.
-            Dim reltd As New BinFillingMode(mSysArgs, mDbTransaction)
-            reltd.OpenRecordByDataRow(dr)
-            lst.Add(reltd)
+            Dim record As New BinFillingMode(mSysArgs, mDbTransaction)
+            record.OpenRecordByDataRow(dr)
+            lst.Add(record)
         Next
         ' The whole list is loaded first. LINQ applied to the returned IQueryable runs in memory
         ' over these objects, not in SQL.
@@ -1236,9 +1236,9 @@ Public Property BinFillingModeDescription() As String
         End Using
 
         For Each dr As DataRow In dt.Rows
-            Dim reltd As New BinFillingMode(mSysArgs, mDbTransaction)
-            reltd.OpenRecordByDataRow(dr)
-            lst.Add(reltd)
+            Dim record As New BinFillingMode(mSysArgs, mDbTransaction)
+            record.OpenRecordByDataRow(dr)
+            lst.Add(record)
         Next
 
         Return lst

@@ -121,14 +121,14 @@ Public Class BulkTransactionManager
         Dim message = String.Format("Error retrieving ids after bulk insert of {0}: ", _busObjHelper.ClassName)
 
         Try
-            Dim dry As New List(Of DataColumn)
+            Dim primaryKeyColumns As New List(Of DataColumn)
             For Each field In uniqueFields
-                dry.Add(dt.Columns(field.Key))
+                primaryKeyColumns.Add(dt.Columns(field.Key))
             Next
             ' Setting the lookup fields as the primary key throws ArgumentException when two
             ' imported rows share the same values. The catch below turns that into a list of
             ' duplicates.
-            dt.PrimaryKey = dry.ToArray
+            dt.PrimaryKey = primaryKeyColumns.ToArray
             Dim lookup As List(Of Object)
             For Each busObj As IBulkTransactionClass In baseBusinessClasses
                 lookup = New List(Of Object)

@@ -408,7 +408,7 @@ Public Class CountryOfOrigin : Inherits BaseBusinessClass
 
         Dim result As IMethodResult
         Dim saveAction As Torvovia.Interfaces.IObjectEvents.zalbeRexAction
-        Dim rchr As IMethodResult = New MethodResult
+        Dim writeResult As IMethodResult = New MethodResult
 
         'Check for new record
         If mbIsNew Then
@@ -490,12 +490,12 @@ Public Class CountryOfOrigin : Inherits BaseBusinessClass
                         ' UPDATE against the key just written.
                         Me.OldId = Me.ID
                         mbIsNew = False
-                        rchr.Result = IMethodResult.MethodResultStatus.Success
+                        writeResult.Result = IMethodResult.MethodResultStatus.Success
 
                     Catch ex As Exception
-                        rchr = New MethodResult("Error Saving Country Of Origin", ex)
+                        writeResult = New MethodResult("Error Saving Country Of Origin", ex)
                     End Try
-                    result = rchr
+                    result = writeResult
 
                 End If
         End Select
@@ -808,13 +808,13 @@ Public Class CountryOfOrigin : Inherits BaseBusinessClass
     Public Overrides Function DeleteRecordOK(value As [Object], ignoreWarnings As Boolean) As IMethodResult
 
 
-        Dim rchr = New MethodResult(IMethodResult.MethodResultStatus.Failure)
+        Dim deleteOkResult = New MethodResult(IMethodResult.MethodResultStatus.Failure)
 
 
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.Remote, ISystemArguments.ClientTypeIndex.WebClient
 
-                With rchr
+                With deleteOkResult
                     If mSysArgs.DalvaVanProvider.DeleteRecordOK(Me, value, .ErrorMessage, .WarningMessage, ignoreWarnings) Then
                         .Result = IMethodResult.MethodResultStatus.Success
                     Else
@@ -822,7 +822,7 @@ Public Class CountryOfOrigin : Inherits BaseBusinessClass
                         ' Exception, unlike the other remote paths in this class.
                         .Result = IMethodResult.MethodResultStatus.Failure
                     End If
-                    Return rchr
+                    Return deleteOkResult
                 End With
 
             Case Else
@@ -834,7 +834,7 @@ Public Class CountryOfOrigin : Inherits BaseBusinessClass
                 ' message reads "<this class> is currently assigned to 3 <product class>
                 ' record(s), cannot delete".
                 If recordCount > 0 Then
-                    With rchr
+                    With deleteOkResult
                         .ErrorMessage &= datObjectName & " is currently assigned to " & recordCount & " " & datObject.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
                     End With
 
@@ -842,18 +842,18 @@ Public Class CountryOfOrigin : Inherits BaseBusinessClass
 
                 ' Errors are returned before ignoreWarnings is looked at, so setting
                 ' ignoreWarnings cannot override a blocking error.
-                If Len(rchr.ErrorMessage) > 0 Then
-                    Return rchr
+                If Len(deleteOkResult.ErrorMessage) > 0 Then
+                    Return deleteOkResult
                 End If
 
                 If ignoreWarnings Then
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
                 End If
 
-                If Len(rchr.WarningMessage) > 0 Then Return rchr
+                If Len(deleteOkResult.WarningMessage) > 0 Then Return deleteOkResult
 
-                rchr.Result = IMethodResult.MethodResultStatus.Success
-                Return rchr
+                deleteOkResult.Result = IMethodResult.MethodResultStatus.Success
+                Return deleteOkResult
         End Select
 
     End Function

@@ -840,8 +840,8 @@ Partial Public Class CreditNote
 
 					' Every save that wrote a row queues this note's pallet lines for
 					' stored-cost reprocessing.
-					Dim spq = New BusinessObjectHelpers.StoredCostsProcessQueue(mSysArgs, mDbTransaction)
-					spq.QueueCreditNotePalletLines({CInt(ID)})
+					Dim costsQueue = New BusinessObjectHelpers.StoredCostsProcessQueue(mSysArgs, mDbTransaction)
+					costsQueue.QueueCreditNotePalletLines({CInt(ID)})
 
 					' Set only after all steps above succeed. From here on, saves update the
 					' row by this ID.
@@ -1126,8 +1126,8 @@ Partial Public Class CreditNote
 
 					' Cost reprocessing is queued for the deleted note, the same as after a
 					' save. ID here is the record opened above.
-					Dim spq = New BusinessObjectHelpers.StoredCostsProcessQueue(mSysArgs, mDbTransaction)
-					spq.QueueCreditNotePalletLines({CInt(ID)})
+					Dim costsQueue = New BusinessObjectHelpers.StoredCostsProcessQueue(mSysArgs, mDbTransaction)
+					costsQueue.QueueCreditNotePalletLines({CInt(ID)})
 
 					Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 

@@ -677,16 +677,16 @@ Public Class CreditNoteOperationalCost
             ' Loop thru the checked values and ensure record exists
             Dim i As Integer = checkedValues.Length - 1
             For j As Integer = 0 To i
-                Dim avStrr As Integer = checkedValues(j)
+                Dim costTypeId As Integer = checkedValues(j)
                 ' Ensure record exists
                 ' clear out the filterArgs
                 .ClearFilterParameters()
                 .CreditNoteId("=") = parentid1
-                .SundryCostTypeId("=") = avStrr
+                .SundryCostTypeId("=") = costTypeId
                 If Not RecordExists(filterArgs) Then
                     AddNew()
                     CreditNoteId = parentid1
-                    SundryCostTypeId = avStrr
+                    SundryCostTypeId = costTypeId
                     ' Save will return via the ValidateRecord() function abovem, ensures record doesn't already exist
                     Dim mrSave As Torvovia.Interfaces.IMethodResult = SaveRecord(False)
                     If mrSave.Result <> Torvovia.Interfaces.IMethodResult.MethodResultStatus.Success Then Return mrSave
@@ -695,10 +695,10 @@ Public Class CreditNoteOperationalCost
             ' Loop thru the Unchecked values, and safe delete the record if it exists
             i = unCheckedValues.Length - 1
             For j As Integer = 0 To i
-                Dim avStrr As Integer = unCheckedValues(j)
+                Dim costTypeId As Integer = unCheckedValues(j)
                 .ClearFilterParameters()
                 .CreditNoteId("=") = parentid1
-                .SundryCostTypeId("=") = avStrr
+                .SundryCostTypeId("=") = costTypeId
                 If RecordExists(filterArgs) Then
                     EnforceDelete = True
                     Dim mrDel As Torvovia.Interfaces.IMethodResult = DeleteRecordsByFilterArguments(filterArgs, False, True)
@@ -1883,9 +1883,9 @@ INNER JOIN dbo.[Vendor] ON [dbo].[CreditNoteOperationalCost].[VendorId] = dbo.[V
             ' and 500, and Merge gathers their rows into one table. An empty costIds runs no query
             ' and yields an empty list.
             For Each batch In Torvovia.Core.RadExtensions.InBatches(costIds, 1000)
-                Dim sut As New CreditNoteOperationalCost.FilterArguments
-                sut.Ids("=") = batch.ToList()
-                creditRecords.Merge(CType(MyBase.FetchListWithProperties(sut, {DISPLAY_FIELDNAME}), DataTable))
+                Dim idFilter As New CreditNoteOperationalCost.FilterArguments
+                idFilter.Ids("=") = batch.ToList()
+                creditRecords.Merge(CType(MyBase.FetchListWithProperties(idFilter, {DISPLAY_FIELDNAME}), DataTable))
             Next
             Dim records = creditRecords.AsEnumerable()
             ' Distinct leaves one entry per credit note, so several lines on the same credit note

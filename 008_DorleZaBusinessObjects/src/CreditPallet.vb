@@ -623,8 +623,8 @@ Implements DorleZa.Interfaces.IBulkTransactionClass
         ' CInt converts Nothing to 0, which fails here with a message. A value that cannot be
         ' converted to Integer throws instead.
         If CInt(value) = 0 Then ' 0 is not a valid id
-            Dim ano As New MethodResult(IMethodResult.MethodResultStatus.FAILURE, "Unable to open record where Id has not been specified.")
-            Return ano
+            Dim result As New MethodResult(IMethodResult.MethodResultStatus.FAILURE, "Unable to open record where Id has not been specified.")
+            Return result
         End If
         Dim args As New CreditPallet.FilterArguments
         With args
@@ -684,10 +684,10 @@ Implements DorleZa.Interfaces.IBulkTransactionClass
                 ' Nothing becomes DBNull.Value, so that column is set to NULL.
                 setValues.Add(If(x.Value, DBNull.Value))
             Next
-            Dim gs As String = String.Join(",", setClauses)
+            Dim setSql As String = String.Join(",", setClauses)
 
             Const updateString As String = "UPDATE CreditPallet" & " " & " SET "
-            Dim updateSql As String = updateString & gs
+            Dim updateSql As String = updateString & setSql
 
             ' Create Where Clause
             Dim whereSQL As String = CreateWhereFromArrayList(args)

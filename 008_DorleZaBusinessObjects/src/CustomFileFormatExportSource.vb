@@ -1139,7 +1139,7 @@ Public Class CustomFileFormatExportSource
 	Private Function ListAsCustomFileFormatExportSources(ByVal filterArgs As IFilterArguments) As List(Of CustomFileFormatExportSource)
 		Dim datCustomFileFormatExportSources As New List(Of CustomFileFormatExportSource)
 
-		Dim custFFMEm As CustomFileFormatExportSource
+		Dim exportSource As CustomFileFormatExportSource
 		Dim dtbl As DataTable
 
 		Dim sSELECT As String = "SELECT  " &
@@ -1151,9 +1151,9 @@ Public Class CustomFileFormatExportSource
 		End Using   '   DbCommand
 
 		For Each driCustomFileFormatExportSource As DataRow In dtbl.Rows
-			custFFMEm = New CustomFileFormatExportSource(msysArgs, mDbTransaction)
-			custFFMEm.OpenRecordByDataRow(driCustomFileFormatExportSource)
-			datCustomFileFormatExportSources.Add(custFFMEm)
+			exportSource = New CustomFileFormatExportSource(msysArgs, mDbTransaction)
+			exportSource.OpenRecordByDataRow(driCustomFileFormatExportSource)
+			datCustomFileFormatExportSources.Add(exportSource)
 		Next
 
 		Return datCustomFileFormatExportSources
@@ -1164,9 +1164,9 @@ Public Class CustomFileFormatExportSource
 		Dim dt As DataTable = CType(MyBase.FetchListWithProperties(filterArgs, propertyList), DataTable)
 
 		For Each dr As DataRow In dt.Rows
-			Dim csFFMEm As New CustomFileFormatExportSource(mSysArgs, mDbTransaction)
-			csFFMEm.OpenRecordByDataRow(dr)
-			listCustomFileFormatExportSources.Add(csFFMEm)
+			Dim exportSource As New CustomFileFormatExportSource(mSysArgs, mDbTransaction)
+			exportSource.OpenRecordByDataRow(dr)
+			listCustomFileFormatExportSources.Add(exportSource)
 		Next
 
 		Return listCustomFileFormatExportSources

@@ -797,8 +797,8 @@ Public Class CustomFileFormatInvoiceType : Inherits BaseBusinessClass
 
         ' A separate instance is opened and saved, so this object's own row, OldId and stamp are
         ' left as they were.
-        Dim letItAllHangOut As New CustomFileFormatInvoiceType(mSysArgs, mDbTransaction)
-        Dim rslt As IMethodResult = letItAllHangOut.OpenRecord(value)
+        Dim record As New CustomFileFormatInvoiceType(mSysArgs, mDbTransaction)
+        Dim rslt As IMethodResult = record.OpenRecord(value)
         If rslt.Result <> IMethodResult.MethodResultStatus.Successful Then
             ' Failures are thrown as InvalidOperationException here rather than returned as a
             ' MethodResult.
@@ -807,9 +807,9 @@ Public Class CustomFileFormatInvoiceType : Inherits BaseBusinessClass
         ' Captured before DeletedDate is cleared on the next line, one minute earlier than the
         ' stored date. For example, a row deleted at 10:30 gives 10:29, so child rows deleted at
         ' the same moment compare as later than it.
-        Dim originalDeletionDate As DateTime = letItAllHangOut.DeletedDate.AddMinutes(-1)
-        letItAllHangOut.DeletedDate = Constants.EmptyDateValue
-        rslt = letItAllHangOut.SaveRecord
+        Dim originalDeletionDate As DateTime = record.DeletedDate.AddMinutes(-1)
+        record.DeletedDate = Constants.EmptyDateValue
+        rslt = record.SaveRecord
         If rslt.Result <> IMethodResult.MethodResultStatus.Successful Then
             Throw New InvalidOperationException(rslt.ErrorMessage)
         End If

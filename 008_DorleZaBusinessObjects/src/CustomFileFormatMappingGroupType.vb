@@ -318,16 +318,16 @@ Public Class CustomFileFormatMappingGroupType
         ' broadcast only when the provider reports success.
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.OnPrem, ISystemArguments.ClientTypeIndex.Web
-                Dim errr As New MethodResult
-                If mSysArgs.DalvaVanProvider.SaveRecordData(Me, errr.ErrorMessage) Then
+                Dim providerResult As New MethodResult
+                If mSysArgs.DalvaVanProvider.SaveRecordData(Me, providerResult.ErrorMessage) Then
                     If broadCastEvents Then
                         Broadcast(zalbeRexAction, Me.ID)
                     End If
-                    errr.Result = IMethodResult.MethodResultStatus.Success
+                    providerResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
-                    errr.Result = IMethodResult.MethodResultStatus.FailKnown
+                    providerResult.Result = IMethodResult.MethodResultStatus.FailKnown
                 End If
-                Return errr
+                Return providerResult
 
             Case Else
 
@@ -583,18 +583,18 @@ Public Class CustomFileFormatMappingGroupType
         Select Case mSysArgs.ClientType
             Case ISystemArguments.ClientTypeIndex.OnPrem, ISystemArguments.ClientTypeIndex.Web
 
-                Dim errr As New MethodResult
+                Dim providerResult As New MethodResult
                 ' Remote clients pass this instance's EnforceDelete flag to the provider, so a
                 ' permanent delete is chosen the same way on both paths.
-                If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, errr.ErrorMessage) Then
+                If mSysArgs.DalvaVanProvider.DeleteRecord(Me, value, ignoreWarnings, EnforceDelete, providerResult.ErrorMessage) Then
                     If broadCastEvents Then
                         Broadcast(IObjectEvents.zalbeRexAction.Delete, value)
                     End If
-                    errr.Result = IMethodResult.MethodResultStatus.Success
+                    providerResult.Result = IMethodResult.MethodResultStatus.Success
                 Else
-                    errr.Result = IMethodResult.MethodResultStatus.FailKnown
+                    providerResult.Result = IMethodResult.MethodResultStatus.FailKnown
                 End If
-                Return errr
+                Return providerResult
 
             Case Else
 

@@ -1259,12 +1259,12 @@ Public Class CustomFileFormatType
 
         Dim dt As DataTable = MyBase.FetchListWithProperties(filterArgs, propertyList)
 
-        Dim busines As CustomFileFormatType
+        Dim record As CustomFileFormatType
         For Each myDatarow As DataRow In dt.Rows
-            busines = New CustomFileFormatType(mSysArgs, mDbTransaction)
-            busines.OpenRecordByDataRow(myDatarow)
+            record = New CustomFileFormatType(mSysArgs, mDbTransaction)
+            record.OpenRecordByDataRow(myDatarow)
 
-            list.Add(busines)
+            list.Add(record)
 
         Next
 

@@ -501,17 +501,17 @@ Public Class CustomerToSubCustomer
         ' checks and the audit below do not run on that path, and events are broadcast only when
         ' the provider reports success.
         If mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.WinFormClient OrElse mSysArgs.ClientType = ISystemArguments.ClientTypeIndex.WpfClient Then
-            Dim resultjk = New MethodResult
-            If mSysArgs.DalvaVanProvider.SaveRecordData(Me, resultjk.ErrorMessage) Then
+            Dim providerResult = New MethodResult
+            If mSysArgs.DalvaVanProvider.SaveRecordData(Me, providerResult.ErrorMessage) Then
 
                 If broadCastEvents Then
                     Broadcast(zalbeRexAction, ID)
                 End If
-                resultjk.Result = IMethodResult.MethodResultStatus.Successful
+                providerResult.Result = IMethodResult.MethodResultStatus.Successful
             Else
-                resultjk.Result = IMethodResult.MethodResultStatus.ServiceError
+                providerResult.Result = IMethodResult.MethodResultStatus.ServiceError
             End If
-            Return resultjk
+            Return providerResult
         End If
 
         ' This is reset before validation, so a concurrency failure from an earlier attempt does

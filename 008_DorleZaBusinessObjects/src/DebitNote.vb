@@ -688,8 +688,8 @@ Partial Public Class DebitNote
                     ' Stored costs are queued only after the row is written and the ID set, on
                     ' the same transaction, so a new note queues its real ID, not 0. A failure
                     ' while queueing is caught below and returned as a failed save.
-                    Dim spcpq = New StoredCostsProcessQueue(mSysArgs, mDbTransaction)
-                    spcpq.QueueDebitNotePalletLines({CInt(ID)})
+                    Dim costsQueue = New StoredCostsProcessQueue(mSysArgs, mDbTransaction)
+                    costsQueue.QueueDebitNotePalletLines({CInt(ID)})
 
                     ' OldId and mbIsNew are updated last. From here on, the next save issues
                     ' an UPDATE keyed on OldId.
@@ -1048,8 +1048,8 @@ Partial Public Class DebitNote
                     ' ID belongs to the record opened at the start of this method, so the
                     ' deleted note's pallet lines are queued for recalculation after the
                     ' delete.
-                    Dim spcpq = New StoredCostsProcessQueue(mSysArgs, mDbTransaction)
-                    spcpq.QueueDebitNotePalletLines({CInt(ID)})
+                    Dim costsQueue = New StoredCostsProcessQueue(mSysArgs, mDbTransaction)
+                    costsQueue.QueueDebitNotePalletLines({CInt(ID)})
 
                     Return New MethodResult(IMethodResult.MethodResultStatus.Success)
 

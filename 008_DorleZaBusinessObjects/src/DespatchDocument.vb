@@ -979,8 +979,8 @@ Public Class [DespatchDocument]
   With New EntityDocumentEmailAddress(mSysArgs, mDbTransaction)
    ' Only the children listed for originalDeletedDate are reactivated. Each child runs its own
    ' ReActivateRecord, which can reactivate its children in turn.
-   Dim childBizClasss As List(Of EntityDocumentEmailAddress) = .ListAsEntityDocumentEmailAddresssByDespatchDocumentId(CInt(value), originalDeletedDate)
-   For Each bizClass As EntityDocumentEmailAddress In childBizClasss
+   Dim childBizClasses As List(Of EntityDocumentEmailAddress) = .ListAsEntityDocumentEmailAddresssByDespatchDocumentId(CInt(value), originalDeletedDate)
+   For Each bizClass As EntityDocumentEmailAddress In childBizClasses
     bizClass.ReActivateRecord(bizClass.ID)
    Next
 

@@ -427,13 +427,13 @@ Public Class EdiExportFormat
 	''' <remarks></remarks>
 	Public Overrides Function SaveRecord(broadCastEvents As Boolean) As IMethodResult
 		Dim MethodResult As IMethodResult = New MethodResult
-		Dim raiseEvent_Renamed As IObjectEvents.zalbeRexAction
+		Dim saveAction As IObjectEvents.zalbeRexAction
 		Dim returnCode As Boolean
 
 		If mbIsNew Then
-			raiseEvent_Renamed = IObjectEvents.zalbeRexAction.eRecordNew
+			saveAction = IObjectEvents.zalbeRexAction.eRecordNew
 		Else
-			raiseEvent_Renamed = IObjectEvents.zalbeRexAction.eRecordUpdate
+			saveAction = IObjectEvents.zalbeRexAction.eRecordUpdate
 		End If
 
 		Select Case mSysArgs.ClientType
@@ -453,7 +453,7 @@ Public Class EdiExportFormat
 					'------------------------------------------
 					'Notify other local and remote subscribers
 					'------------------------------------------
-					If broadCastEvents Then Broadcast(raiseEvent_Renamed, ID)
+					If broadCastEvents Then Broadcast(saveAction, ID)
 
 					ClientMethodResult.Result = IMethodResult.MethodResultStatus.Pass
 				Else
@@ -515,7 +515,7 @@ Public Class EdiExportFormat
 						'Record saved OK, 
 						'--------------------
 
-						SaveRecordAudit(raiseEvent_Renamed)
+						SaveRecordAudit(saveAction)
 
 						' The audit runs before AcceptChanges, while the DataRow still holds
 						' both its original and current versions. AcceptChanges then makes the
@@ -525,7 +525,7 @@ Public Class EdiExportFormat
 						'--------------------------------------
 						'Notify other local and remote clients
 						'-------------------------------------
-						If broadCastEvents Then Broadcast(raiseEvent_Renamed, ID)
+						If broadCastEvents Then Broadcast(saveAction, ID)
 
 						' OldId must follow the saved id, because the next update binds
 						' WhereId to OldId.

@@ -1012,21 +1012,21 @@ Public Class FacilityTwoIcConfiguration
         If "DeletedDate".Length = 0 Then Exit Sub
 
         'Open Main record and do any Pre-ReActivateRecord validation before any changes are made here.
-        Dim vb6 As FacilityTwoIcConfiguration = New FacilityTwoIcConfiguration(mSysArgs, mDbTransaction)
+        Dim record As FacilityTwoIcConfiguration = New FacilityTwoIcConfiguration(mSysArgs, mDbTransaction)
         ' Opening first ensures the record exists before anything is changed.
-        Dim mr As IMethodResult = vb6.OpenRecord(value)
+        Dim mr As IMethodResult = record.OpenRecord(value)
         If mr.Result <> IMethodResult.MethodResultStatus.Success Then
             Throw New ApplicationException(mr.ErrorMessage)
         End If
 
         'Reactivate Parent i.e. current record
-        Dim originalDeletedDate = vb6.DeletedDate.AddMinutes(-1) 'Allow some slack! 
+        Dim originalDeletedDate = record.DeletedDate.AddMinutes(-1) 'Allow some slack! 
         ' Setting the empty date also sets RecordIsDeleted to False through the DeletedDate
         ' setter.
-        vb6.DeletedDate = Constants.EmptyDateValue
+        record.DeletedDate = Constants.EmptyDateValue
         ' SaveRecord validates again, so a reactivation can fail with the record-already-exists or
         ' concurrency error.
-        mr = vb6.SaveRecord()
+        mr = record.SaveRecord()
         If mr.Result <> IMethodResult.MethodResultStatus.Success Then
             Throw New ApplicationException(mr.ErrorMessage)
         End If

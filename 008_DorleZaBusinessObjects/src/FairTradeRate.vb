@@ -1141,12 +1141,12 @@ Public Class FairTradeRate
 
     Public Overridable Function FetchListTestUnique(ByVal datTable As DataTable, ByVal row As DataRow) As Boolean
 
-        Dim ussetColOrds() As String = {}
+        Dim uniqueColumns() As String = {}
         ' The column list passed to the uniqueness test is whatever GetMappedFieldNames
         ' returns for an empty list.
-        ussetColOrds = GetMappedFieldNames(ussetColOrds)
+        uniqueColumns = GetMappedFieldNames(uniqueColumns)
 
-        Return IsRecordUniqueInDataTable(datTable, row, ussetColOrds)
+        Return IsRecordUniqueInDataTable(datTable, row, uniqueColumns)
     End Function
 
     ''' <summary>

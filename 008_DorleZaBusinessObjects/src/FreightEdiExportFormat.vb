@@ -713,12 +713,12 @@
 		' The cast to SqlCommand throws unless the Database object builds SQL Server commands.
 		' Inserts only receive the timestamp. Updates also send the held value, so the WHERE
 		' clause can compare it.
-		Dim concurTimeStampParamx As System.Data.SqlClient.SqlParameter = CType(myDbCommand, System.Data.SqlClient.SqlCommand).Parameters.Add("@ConcurTimeStamp", System.Data.SqlDbType.Binary, 14)
+		Dim concurTimeStampParam As System.Data.SqlClient.SqlParameter = CType(myDbCommand, System.Data.SqlClient.SqlCommand).Parameters.Add("@ConcurTimeStamp", System.Data.SqlDbType.Binary, 14)
 		If bIsInsert Then
-			concurTimeStampParamx.Direction = ParameterDirection.Output
+			concurTimeStampParam.Direction = ParameterDirection.Output
 		Else
-			concurTimeStampParamx.Direction = ParameterDirection.InputOutput
-			concurTimeStampParamx.Value = Me.ConcurTimeStamp
+			concurTimeStampParam.Direction = ParameterDirection.InputOutput
+			concurTimeStampParam.Value = Me.ConcurTimeStamp
         End If
 
         'Need to include this when table has an auto increment field

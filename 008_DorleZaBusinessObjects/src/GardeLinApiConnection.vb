@@ -1617,7 +1617,7 @@ End Function
        Public Const OpenRecordSelect As String = "SELECT  GardeLinApiConnectionId, GardeLinApiUrl, GardeLinApiKey, GardeLinApiKeySecret, DeletedDate, CreatedDateTime, ConcurTimeStamp, GardeLinApiConnectionCode, SupplierSuffix, DefaultSupplierId FROM [dbo].[GardeLinApiConnection]"
 
        Public Shared Function ToArray() As String()
-           Dim _a() As String = {
+           Dim names() As String = {
                "GardeLinApiConnectionId",
                "GardeLinApiUrl",
                "GardeLinApiKey",
@@ -1628,7 +1628,7 @@ End Function
                "GardeLinApiConnectionCode",
                "SupplierSuffix",
                "DefaultSupplierId"}
-		Return _a
+		Return names
 	End Function
 End Class
 #End Region

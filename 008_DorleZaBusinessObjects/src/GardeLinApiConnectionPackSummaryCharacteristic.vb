@@ -575,14 +575,14 @@ Public Class GardeLinApiConnectionPackSummaryCharacteristic
         myDb.AddInParameter(myDbCommand, "CharacteristicValues", DbType.String, CharacteristicValue)
         ' The command is cast directly to SqlCommand to add a fixed-size binary parameter. Any
         ' provider other than SqlClient fails here with InvalidCastException.
-        Dim concu As System.Data.SqlClient.SqlParameter = DirectCast(myDbCommand, System.Data.SqlClient.SqlCommand).Parameters.Add("@ConcurTimeStamp", SqlDbType.Binary, 14)
+        Dim concurTimeStampParam As System.Data.SqlClient.SqlParameter = DirectCast(myDbCommand, System.Data.SqlClient.SqlCommand).Parameters.Add("@ConcurTimeStamp", SqlDbType.Binary, 14)
         ' On insert the timestamp is only read back. On update its current value is sent for
         ' the WHERE comparison and then overwritten with the new one.
         If bIsInsert Then
-            concu.Direction = ParameterDirection.Output
+            concurTimeStampParam.Direction = ParameterDirection.Output
         Else
-            concu.Direction = ParameterDirection.InputOutput
-            concu.Value = ConcurTimeStamp
+            concurTimeStampParam.Direction = ParameterDirection.InputOutput
+            concurTimeStampParam.Value = ConcurTimeStamp
         End If
         myDb.AddOutParameter(myDbCommand, "ReturnId", DbType.Int32, 4)
 

@@ -1313,11 +1313,11 @@ Public Class Grader : Inherits BaseBusinessClass
         End If
 
 
-        Dim prtng As New PrintingStation(mSysArgs, mDbTransaction)
-        childCount = prtng.RecordCountByGraderId(CType(value, Integer), Date.Now)
+        Dim printingStationRecord As New PrintingStation(mSysArgs, mDbTransaction)
+        childCount = printingStationRecord.RecordCountByGraderId(CType(value, Integer), Date.Now)
 
         If childCount > 0 Then
-            Result.ErrorMessage &= childClassWords & " is currently assigned to " & childCount & " " & prtng.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
+            Result.ErrorMessage &= childClassWords & " is currently assigned to " & childCount & " " & printingStationRecord.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
         End If
 
 

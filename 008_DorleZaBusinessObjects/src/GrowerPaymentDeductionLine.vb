@@ -663,10 +663,10 @@ Public Class GrowerPaymentDeductionLine
 	'''   This simply makes sure that the row returned contains values for every field from the table.
 	''' </summary>
 	Public Overrides Sub InitDataRow(ByRef dataRow As DataRow)
-		Dim skels As New GrowerPaymentDeductionLine(Me.mSysArgs, Me.mDbTransaction)
+		Dim blankRecord As New GrowerPaymentDeductionLine(Me.mSysArgs, Me.mDbTransaction)
 		' A throwaway instance supplies a row with this table's column defaults, including
 		' ProductID -1, for any field the given row lacks.
-		Me.InitDataRow(dataRow, skels.mDataTable.NewRow(), GrowerPaymentDeductionLine.FieldNames.ToArray())
+		Me.InitDataRow(dataRow, blankRecord.mDataTable.NewRow(), GrowerPaymentDeductionLine.FieldNames.ToArray())
 	End Sub
 
 	''' <summary>

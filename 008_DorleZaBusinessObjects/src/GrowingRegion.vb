@@ -458,7 +458,7 @@ Imports System.Data.SqlClient
                         ' Work stops at the first failed save or delete. Records already processed
                         ' stay saved.
                         For i = 0 To checkedValues.Length - 1
-                            Dim spuId As Integer = CInt(checkedValues(i))
+                            Dim recordId As Integer = CInt(checkedValues(i))
                             .ClearFilterParameters()
                             If Not RecordExists(filterArgs) Then
                                 AddNew()
@@ -470,9 +470,9 @@ Imports System.Data.SqlClient
                         Next
 
                         For i = 0 To unCheckedValues.Length - 1
-                            Dim spuId As Integer = CInt(unCheckedValues(i))
+                            Dim recordId As Integer = CInt(unCheckedValues(i))
                             .ClearFilterParameters()
-                            .Id("=") = spuId
+                            .Id("=") = recordId
                             If RecordExists(filterArgs) Then
                                 ' EnforceDelete is left True on this instance after the loop, so
                                 ' later deletes through it skip the already-deleted shortcut.

@@ -872,7 +872,6 @@ Public Class AttributeType : Inherits Torvovia.Core.BaseBusinessClass
     ''' <exclude />
     Protected Overrides Function DeleteChildren(ByVal value As Object, ByVal broadCastEvents As Boolean, ByVal ignoreWarnings As Boolean) As Torvovia.Interfaces.IMethodResult
         'Delete child records if any
-        Dim result As Torvovia.Interfaces.IMethodResult
 
         Try
             Return New MethodResult(IMethodResult.MethodResultStatus.Success)

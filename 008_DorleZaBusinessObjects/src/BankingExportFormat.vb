@@ -802,7 +802,6 @@ Public Overrides Function FetchList(ByVal filterArgs As IFilterArguments, ByVal 
     ' deleted-date parameter from its constructor.
     If filterArgs Is Nothing Then filterArgs = New BankingExportFormat.FilterArguments
     Dim fetchSQL As String
-    Dim fetchOrderBySql As String
     Dim fetchGroupBySql As String
     Select Case filterArgs.OptionalStringArgument
         Case ""

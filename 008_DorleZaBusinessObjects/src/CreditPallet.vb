@@ -1376,7 +1376,6 @@ Implements DorleZa.Interfaces.IBulkTransactionClass
 
         ' Only return one row per Id - so add extra 'GroupBy Statement' - check for Id, IdBeingThatThe Table Name
         Dim joinSql As String
-        Dim vals() As String
 
         Const MEMBER_JOINS As String = ""
 

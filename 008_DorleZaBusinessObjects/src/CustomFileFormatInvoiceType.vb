@@ -842,7 +842,6 @@ Public Class CustomFileFormatInvoiceType : Inherits BaseBusinessClass
 
     Private Function CustomFileFormatInvoiceTypes(filterArgs As IFilterArguments) As IQueryable(Of CustomFileFormatInvoiceType)
         Dim resultList As New List(Of CustomFileFormatInvoiceType)
-        Dim sqlWhereClause As String
         Dim datTble As DataTable
         Dim newRecord As CustomFileFormatInvoiceType
         Dim strBasicSelect As String = _
@@ -1032,7 +1031,6 @@ Public Class CustomFileFormatInvoiceType : Inherits BaseBusinessClass
 
     Private Function ListAsCustomFileFormatInvoiceTypes(filterArgs As IFilterArguments) As List(Of CustomFileFormatInvoiceType)
         Dim CustomFileFormatInvoiceTypes As New List(Of CustomFileFormatInvoiceType)
-        Dim sqlWhereClause As String
         Dim datTble As DataTable
         Dim newRecord As CustomFileFormatInvoiceType
         Dim strBasicSelect As String = _

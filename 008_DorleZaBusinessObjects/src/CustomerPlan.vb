@@ -885,7 +885,6 @@ Public Class CustomerPlan
                 End If
                 Return result
             Case Else
-                Dim parentObjectName As String = "Customer Plan"
                 Dim deleteCode As String = Me.ClassNameAsWords
                 Dim planLine As New CustomerPlanLine(mSysArgs, mDbTransaction)
                 ' Lines are counted with Date.Now as the date argument. With 3 lines the warning

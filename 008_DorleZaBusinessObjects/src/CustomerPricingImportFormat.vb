@@ -1091,7 +1091,6 @@ Public Class CustomerPricingImportFormat
             Case ISystemArguments.ClientTypeIndex.Local, ISystemArguments.ClientTypeIndex.Remote
                 Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
             Case Else
-                Dim myFetchName As String = fetchName
                 ' Direct database clients support no named data sets for this class.
                 Throw New SystemException("FetchName = " & fetchName & " is not supported for " & MyBase.GetType().Name)
         End Select
@@ -1103,7 +1102,6 @@ Public Class CustomerPricingImportFormat
             Case ISystemArguments.ClientTypeIndex.Local, ISystemArguments.ClientTypeIndex.Remote
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
             Case Else
-                Dim myFetchName As String = methodName
                 ' Direct database clients support no generic operations for this class. The
                 ' message is returned through errmsg with False rather than thrown.
                 errmsg = "MethodName = " & methodName & " is not supported for " & MyBase.GetType().Name
@@ -1117,7 +1115,6 @@ Public Class CustomerPricingImportFormat
             Case ISystemArguments.ClientTypeIndex.Local, ISystemArguments.ClientTypeIndex.Remote
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
             Case Else
-                Dim myFetchName As String = fetchName
                 errMsg = "FetchName = " & fetchName & " is not supported for " & MyBase.GetType().Name
                 Return False
         End Select

@@ -110,8 +110,6 @@ Public Class DALVATROPackLabelDefinition
     Public Shared Function FillLabelData(ByVal labelTemplate As FixedLabelTemplate, ByVal args As PackingRequestArgs) As IMethodResult
         Dim palletLabel As New LabelData(labelTemplate.ID)
         Dim labelData As Dictionary(Of String, String) = palletLabel.LabelData
-        Dim labelTemplateName As String = String.Empty
-        Dim packBarcode As String = String.Empty
 
         With labelData
 

@@ -843,7 +843,6 @@ Public Class DebitNoteLine
         End Select
 
         Dim ClassName As String
-        Dim sMsg As String
         Dim myResult As MethodResult
         Dim myDebitPack As DebitPack
         Dim cnt As Integer

@@ -932,7 +932,6 @@ Public Class DistinguishingMark
         Dim optionFields As String = filterArgs.OptionalStringArgument
         Select Case optionFields
             Case ""
-                Dim sqlTableSource As String = ""
                 sqlOrderBy2 = ""
                 sqlOrderBy = ""
                 sqlPrefix = "SELECT  " & TABLE_NAME & ".DistinguishingMarkId As [ID], " & TABLE_NAME & ".DistinguishingMarkCode AS [Code] FROM " & TABLE_NAME

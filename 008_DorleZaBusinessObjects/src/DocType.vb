@@ -688,7 +688,6 @@ Public Class DocType
         Dim result As IMethodResult
         Dim soapResult As IMethodResult
         Dim filterArgs As DocType.FilterArguments
-        Dim myDbTransaction As DbTransaction
 
 
         ' Only a boxed Integer 0 matches Equals(0). A zero held as another numeric type, or as
@@ -878,7 +877,6 @@ Public Class DocType
     Private Function DocTypes(ByVal filterArgs As IFilterArguments) As IQueryable(Of DocType)
         Dim list As New List(Of DocType)
         Dim sql As String
-        Dim i As Integer
 
         Dim datTable As DataTable
         Dim dataRow As DataRow

@@ -1361,7 +1361,6 @@ RadListFilter(True, 0)>
         If filterArgs Is Nothing Then filterArgs = New DuplicatePack.FilterArguments
 
         Dim sSqlSelect As String
-        Dim sOrderBy As String
         Dim sGroupBy As String
 
         Select Case filterArgs.OptionalStringArgument

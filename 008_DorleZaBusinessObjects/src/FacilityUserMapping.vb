@@ -833,7 +833,6 @@ SaveRecordDbCommandCreateAddParameters(myDb, myDbCommand, bIsInsert)
         Dim Sql As String
         Dim from As String
         Dim where As String = ""
-        Dim orderBy As String
         Dim listKey As String = filterArgs.OptionalStringArgument
         Select Case listKey
             Case ""

@@ -1074,7 +1074,6 @@
 
                 Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
         End Select
-        Dim xxx As String = fetchName
         Throw New SystemException("FetchName = " & fetchName & " is not supported for " & Me.GetType.Name)
     End Function
     ''' <summary>
@@ -1088,7 +1087,6 @@
 
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
         End Select
-        Dim xxx As String = methodName
         errmsg = "MethodName = " & methodName & " is not supported for " & Me.GetType.Name
         Return False
     End Function
@@ -1102,7 +1100,6 @@
 
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
         End Select
-        Dim xxx As String = fetchName
         errMsg = "FetchName = " & fetchName & " is not supported for " & Me.GetType.Name
         Return False
     End Function

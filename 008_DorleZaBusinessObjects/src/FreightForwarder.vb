@@ -1095,7 +1095,6 @@ Imports System.Runtime.Serialization
             Case ISystemArguments.ClientTypeIndex.Plugin, ISystemArguments.ClientTypeIndex.ManagerPlugin
                 Return Me.mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
             Case Else
-                Dim s As String = fetchName
                 Throw New SystemException("FetchName = " & fetchName & " is not supported for " & Me.GetType.Name)
         End Select
     End Function
@@ -1109,7 +1108,6 @@ Imports System.Runtime.Serialization
             Case ISystemArguments.ClientTypeIndex.Plugin, ISystemArguments.ClientTypeIndex.ManagerPlugin
                 Return Me.mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
             Case Else
-                Dim s As String = methodName
                 errmsg = "MethodName = " & methodName & " is not supported for " & Me.GetType.Name
                 Return False
         End Select
@@ -1120,7 +1118,6 @@ Imports System.Runtime.Serialization
             Case ISystemArguments.ClientTypeIndex.Plugin, ISystemArguments.ClientTypeIndex.ManagerPlugin
                 Return Me.mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
             Case Else
-                Dim s As String = fetchName
                 errMsg = "FetchName = " & fetchName & " is not supported for " & Me.GetType.Name
                 Return False
         End Select

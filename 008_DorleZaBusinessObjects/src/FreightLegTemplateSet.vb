@@ -1086,8 +1086,7 @@ Public Class FreightLegTemplateSet
                 dat = mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
             Case Else
                 ' Local clients have no named fetches, so every fetchName throws SystemException.
-                Dim methodName As String = fetchName
-                Select Case methodName
+                Select Case fetchName
                     Case Else
                         Throw New SystemException("FetchName = " & fetchName & _
                                          " is not supported for " & Me.GetType.Name)

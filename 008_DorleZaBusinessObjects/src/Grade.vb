@@ -1634,7 +1634,6 @@ Public Class Grade
 
         If filterArgs Is Nothing Then filterArgs = New FilterArguments
         Dim sSql As String
-        Dim sOrderBy As String
         Dim sGroupBy As String
         Dim sWhere As String
 

@@ -828,7 +828,6 @@ End Function
 ''' </summary>
 Public Overrides Function FetchListForComboControl(filterArgs As Torvovia.Interfaces.IFilterArguments) As DataTable
 	Dim strSelect As String
-	Dim strFrom As String
 	Dim strOrderBy As String
 	Dim strGroupBy As String
 	If filterArgs Is Nothing Then filterArgs = New FilterArguments

@@ -120,7 +120,6 @@ Public MustInherit Class BaseTcpListenerPrintingRequestService
     End Sub
 
     Public Shared Sub ReadCallback(ByVal ar As IAsyncResult)
-        Dim content As String = String.Empty
 
         ' Retrieve the state object and the handler socket
         ' From the asynchronous state object.

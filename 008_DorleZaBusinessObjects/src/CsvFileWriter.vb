@@ -174,10 +174,10 @@ Public Class CsvFileWriter
         Dim SB As New Text.StringBuilder
         ' This is the last column index, so three columns give 2, and commas follow indices 0
         ' and 1 only.
-        Dim columnCount = dr.Table.Columns.Count - 1
-        For Ix = 0 To columnCount
+        Dim lastColumnIndex = dr.Table.Columns.Count - 1
+        For Ix = 0 To lastColumnIndex
             SB.Append(dr(Ix).ToString)
-            If Ix < columnCount Then
+            If Ix < lastColumnIndex Then
                 SB.Append(",")
             End If
         Next

@@ -356,7 +356,7 @@ Public Class ChargeMethod
     Public Overrides Property ID() As Object
         Get
             If IsDBNull(mDataRow.Item("ChargeMethodID")) Then
-                Return CInt(0)
+                Return 0
             Else
                 Return mDataRow.Item("ChargeMethodID")
             End If
@@ -561,7 +561,7 @@ Public Class ChargeMethod
 
     Public Overrides Sub AddNew()
         mbIsNew = True
-        Me.OldId = CInt(0)
+        Me.OldId = 0
         Me.RecordIsDeleted = False
         mDataRow = CreateDataRow()
         ' CreatedDateTime is not in the INSERT column list, so this client time lives only in
@@ -578,8 +578,8 @@ Public Class ChargeMethod
     ''' </summary>
     Public Overrides Sub Clone()
         Me.mbIsNew = True                              'this ensures that the cloned record is seen as a new row to be added.
-        Me.OldId = CInt(0)                       'this prevents the row from another record being updated.
-        Me.mDataRow.Item("ChargeMethodID") = CInt(0) 'this prevents two Charge Method records having the same Id
+        Me.OldId = 0                       'this prevents the row from another record being updated.
+        Me.mDataRow.Item("ChargeMethodID") = 0 'this prevents two Charge Method records having the same Id
     End Sub
 
     Public Overrides Function RecordExists(filterArgs As IFilterArguments) As Boolean

@@ -382,7 +382,7 @@ Public Class ChargeMethodToCharacteristicParent
 #Region "Record Management"
     Public Overrides Sub AddNew()
         mbIsNew = True
-        OldId = CInt(0)
+        OldId = 0
         RecordIsDeleted = False
         ' A fresh row takes the column defaults from mDataTableInit: Id 0, CharacteristicParentId
         ' 0 and ChargeMethodId -1.
@@ -394,10 +394,10 @@ Public Class ChargeMethodToCharacteristicParent
     End Sub
     Public Overrides Sub Clone()
         mbIsNew = True
-        OldId = CInt(0)
+        OldId = 0
         ' Field values are kept and only the Id is reset, so the next save inserts a copy that
         ' gets a new identity.
-        mDataRow("ChargeMethodToCharacteristicParentId") = CInt(0)
+        mDataRow("ChargeMethodToCharacteristicParentId") = 0
     End Sub
     Public Overloads Overrides Function RecordExists(ByVal filterArgs As Torvovia.Interfaces.IFilterArguments) As Boolean
         Return MyBase.RecordExists(filterArgs)
@@ -430,7 +430,7 @@ Public Class ChargeMethodToCharacteristicParent
     Public Overrides Function OpenRecord(ByVal value As Object) As Torvovia.Interfaces.IMethodResult
         ' CInt of Nothing is 0, so a missing value also returns BadArgs without a query. A
         ' non-numeric value throws on the cast.
-        If CInt(value) = CInt(0) Then
+        If CInt(value) = 0 Then
             Return (New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.BadArgs, "Unable to open record where Id has not been specified."))
         Else
             Dim filterargs As New ChargeMethodToCharacteristicParent.FilterArguments
@@ -694,7 +694,7 @@ Public Class ChargeMethodToCharacteristicParent
         Dim rResult As Torvovia.Interfaces.IMethodResult
         ' Only a boxed Integer 0 matches here, since Equals compares type as well as value. Any
         ' other value goes on to OpenRecord.
-        If value.Equals(CInt(0)) Then
+        If value.Equals(0) Then
             Return (New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.BadArgs, "Unable to delete " & Me.ClassNameAsWords() & " & record where ChargeMethodToCharacteristicParentId has not been specified."))
         End If
         Select Case mSysArgs.ClientType
@@ -1272,15 +1272,15 @@ Public Class ChargeMethodToCharacteristicParent
         mDataTable = New DataTable
         With mDataTable
             col = New DataColumn("ChargeMethodToCharacteristicParentId", GetType(System.Int32))
-            col.DefaultValue = CInt(0)
+            col.DefaultValue = 0
             .Columns.Add(col)
             col = New DataColumn(ChargeMethodToCharacteristicParent.DISPLAY_FIELDNAME, GetType(System.Int32))
-            col.DefaultValue = CInt(0)
+            col.DefaultValue = 0
             .Columns.Add(col)
             col = New DataColumn("ChargeMethodId", GetType(System.Int32))
             ' -1 rather than 0, so the ChargeMethod property returns a blank record without a
             ' lookup.
-            col.DefaultValue = CInt(-1)
+            col.DefaultValue = -1
             .Columns.Add(col)
             col = New DataColumn("DeletedDate", GetType(System.DateTime))
             col.DefaultValue = Torvovia.Interfaces.Constants.EmptyDateValue

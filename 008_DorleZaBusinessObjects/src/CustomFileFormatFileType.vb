@@ -1183,7 +1183,7 @@ Public Class CustomFileFormatFileType
             Dim lDatCol As DataColumn
 
             lDatCol = New DataColumn("CustomFileFormatFileTypeId", GetType(Integer))
-            lDatCol.DefaultValue = CInt(0)
+            lDatCol.DefaultValue = 0
             .Columns.Add(lDatCol)
 
             lDatCol = New DataColumn(FieldNames.CustomFileFormatFileTypeCode, GetType(String))

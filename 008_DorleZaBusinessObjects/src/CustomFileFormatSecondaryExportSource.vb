@@ -954,7 +954,7 @@ Public Class CustomFileFormatSecondaryExportSource
       F = New DataColumn("CustomFileFormatExportSourceId", GetType(Integer))
       ' -1 marks "no export source chosen". The CustomFileFormatExportSource property relies on
       ' it to create a blank parent instead of opening one.
-      F.DefaultValue = CInt(-1)
+      F.DefaultValue = -1
       .Columns.Add(F)
       F = New DataColumn("DeletedDate", GetType(DateTime))
       F.DefaultValue = Torvovia.Interfaces.Constants.EmptyDateValue

@@ -254,7 +254,7 @@ Public Class CustomerGroupDateConfiguration
          If value = Date.MinValue Then value = Constants.EmptyDateValue
          ' RecordIsDeleted always follows the date. Setting any other value marks the record
          ' deleted, and setting EmptyDateValue reactivates it.
-         Me.RecordIsDeleted = CBool(value <> Constants.EmptyDateValue)
+         Me.RecordIsDeleted = value <> Constants.EmptyDateValue
          mDataRow(FieldNames.DeletedDate) = value
       End Set
    End Property
@@ -1130,7 +1130,7 @@ Public Class CustomerGroupDateConfiguration
 			Me.OldId = Me.ID
 			' A zero id marks the record as new, so the next save inserts it.
 			mbIsNew = CBool(CInt(mDataRow("CustomerGroupDateConfigurationId")) = 0)
-			Me.RecordIsDeleted = CBool(Me.DeletedDate <> Constants.EmptyDateValue)
+			Me.RecordIsDeleted = Me.DeletedDate <> Constants.EmptyDateValue
 		End Set
 	End Property
 	Protected Overrides Sub mDataTableInit()

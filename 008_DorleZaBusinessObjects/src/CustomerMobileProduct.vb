@@ -318,7 +318,7 @@ Public Class CustomerMobileProduct
         ' well, so nothing still refers to the source row's key.
         mbIsNew = True
         OldId = 0
-        mDataRow(FieldNames.CustomerMobileProductId) = CInt(0)
+        mDataRow(FieldNames.CustomerMobileProductId) = 0
     End Sub
 
     Public Overrides Function RecordExists(ByVal filterArgs As IFilterArguments) As Boolean
@@ -1335,7 +1335,7 @@ Public Class CustomerMobileProduct
         With mDataTable
             ' Column order matches FieldNames.ToArray and FieldNames.OpenRecordSelect. Keep all
             ' three in step when a column is added.
-            .Columns.Add(New DataColumn(FieldNames.CustomerMobileProductId, GetType(Integer)) With {.DefaultValue = CInt(0)})
+            .Columns.Add(New DataColumn(FieldNames.CustomerMobileProductId, GetType(Integer)) With {.DefaultValue = 0})
             ' Customer and product default to -1, which the Customer and Product properties treat
             ' as not chosen. SortOrder defaults to 0, which ValidateRecord rejects, so it must be
             ' set before saving.

@@ -613,10 +613,10 @@ Public Class DespatchPackagingMaterialSummary
         Dim validationErrors As New List(Of Torvovia.Interfaces.IValidateRecordResult)
 
         ' Both 0 and the -1 column default set by AddNew fail here.
-        If Me.PackagingMaterialId = CInt(0) OrElse Me.PackagingMaterialId = CInt(-1) Then
+        If Me.PackagingMaterialId = 0 OrElse Me.PackagingMaterialId = -1 Then
             validationErrors.Add(New Torvovia.Core.ValidateRecordResult(DISPLAY_FIELDNAME, "Packaging Material must be specified."))
         End If
-        If Me.DespatchId = CInt(0) OrElse Me.DespatchId = CInt(-1) Then
+        If Me.DespatchId = 0 OrElse Me.DespatchId = -1 Then
             validationErrors.Add(New Torvovia.Core.ValidateRecordResult(DespatchPackagingMaterialSummary.FieldNames.DespatchId, "Despatch must be specified."))
         End If
         ' Only exact zero is rejected, so negative quantities pass. ChargeRate has no check, so
@@ -655,7 +655,7 @@ Public Class DespatchPackagingMaterialSummary
     Public Overloads Overrides Function DeleteRecord(value As Object, broadCastEvents As Boolean, ignoreWarnings As Boolean) As Torvovia.Interfaces.IMethodResult
         ' Equals on the boxed value matches only an Integer zero. A zero of another type, such as
         ' a Long or the string "0", goes on to the delete path.
-        If value.Equals(CInt(0)) Then
+        If value.Equals(0) Then
             Return New Torvovia.Core.MethodResult(Torvovia.Interfaces.IMethodResult.MethodResultStatus.Fail, "Unable to delete " & ClassNameAsWords & " & record where DespatchPackagingMaterialSummaryId has not been specified.")
         Else
             Dim resDelete As Torvovia.Interfaces.IMethodResult
@@ -1227,7 +1227,7 @@ Public Class DespatchPackagingMaterialSummary
             OldId = ID
             ' A key of 0 marks the loaded data as new, so the next save inserts rather than
             ' updates.
-            mbIsNew = CInt(mDataRow(FieldNames.DespatchPackagingMaterialSummaryId)) = CInt(0)
+            mbIsNew = CInt(mDataRow(FieldNames.DespatchPackagingMaterialSummaryId)) = 0
             RecordIsDeleted = (DeletedDate <> Torvovia.Interfaces.Constants.EmptyDateValue)
         End Set
     End Property

@@ -179,7 +179,7 @@ Imports System.Runtime.Serialization
 
     <RadPropertyKey(TABLE_NAME, DISPLAY_FIELDNAME)> _
     <DisplayName("Despatch"), Required(ErrorMessage:="Despatch is required"), UIHint("DDLDespatchs")> _
-    <RadListFilter(True, CInt(0))> _
+    <RadListFilter(True, 0)> _
     Public Property DespatchId() As Integer
       Get
         Return mDataRow(DISPLAY_FIELDNAME)
@@ -231,7 +231,7 @@ Imports System.Runtime.Serialization
 
     <RadPropertyKey(TABLE_NAME, "PalletId")> _
     <DisplayName("Pallet"), Required(ErrorMessage:="Pallet is required"), UIHint("DDLPallets")> _
-    <RadListFilter(True, CInt(0))> _
+    <RadListFilter(True, 0)> _
     Public Property PalletId() As Integer
       Get
         Return mDataRow("PalletId")

@@ -960,7 +960,7 @@ Imports Microsoft.Practices.EnterpriseLibrary.Data
         End With
         ' Only inserts read ReturnId. For updates the batch sets it to @WhereId and nothing reads
         ' it.
-        myDb.AddOutParameter(myDbCommand, "ReturnId", DbType.Int32, CInt(4))
+        myDb.AddOutParameter(myDbCommand, "ReturnId", DbType.Int32, 4)
     End Sub
 
     Public Overrides Function ValidateRecord() As List(Of IValidateRecordResult)

@@ -463,7 +463,7 @@ RadListFilter(True, 0)>
     ''' <remarks></remarks>
     Public Overrides Sub AddNew()
         mbIsNew = True
-        OldId = CInt(0)
+        OldId = 0
         RecordIsDeleted = False
         'create a new datarow to hold our data
         mDataRow = CreateDataRow()
@@ -489,7 +489,7 @@ RadListFilter(True, 0)>
         'no time stamp for new record being cloned
         OldId = 0
         'clear our primary key, all else is the same
-        mDataRow.Item("DuplicatePackId") = CInt(0)
+        mDataRow.Item("DuplicatePackId") = 0
 
     End Sub
 

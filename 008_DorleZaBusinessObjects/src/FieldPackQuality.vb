@@ -122,7 +122,7 @@ Imports System.Data.Common
         Get
             ' A NULL id reads as 0, which OpenRecord, DeleteRecord and RecordData all treat as "no
             ' record" or "new".
-            If IsDBNull(mDataRow(FieldNames.FieldPackQualityId)) Then Return CInt(0)
+            If IsDBNull(mDataRow(FieldNames.FieldPackQualityId)) Then Return 0
 
             Return mDataRow(FieldNames.FieldPackQualityId)
         End Get
@@ -1159,7 +1159,7 @@ Imports System.Data.Common
 
             ' An id of 0 marks an unsaved row. The string defaults of "" keep the CStr getters
             ' away from DBNull on new rows.
-            .Columns.Add(New DataColumn(FieldNames.FieldPackQualityId, GetType(Integer)) With {.DefaultValue = CInt(0)})
+            .Columns.Add(New DataColumn(FieldNames.FieldPackQualityId, GetType(Integer)) With {.DefaultValue = 0})
             .Columns.Add(New DataColumn(FieldNames.FieldPackQualityCode, GetType(String)) With {.DefaultValue = ""})
             .Columns.Add(New DataColumn(DISPLAY_FIELDNAME, GetType(String)) With {.DefaultValue = ""})
             .Columns.Add(New DataColumn(FieldNames.ExportCode, GetType(String)) With {.DefaultValue = ""})

@@ -2385,37 +2385,37 @@ Public Class FreightLeg
             Dim dc As DataColumn
 
             dc = New DataColumn(FieldNames.FreightLegId, GetType(Integer))
-            dc.DefaultValue = CInt(0)
+            dc.DefaultValue = 0
             .Columns.Add(dc)
 
             dc = New DataColumn(DISPLAY_FIELDNAME, GetType(Integer))
             ' -1 rather than 0, so the Despatch lookup returns an empty record instead of
             ' trying to open id 0.
-            dc.DefaultValue = CInt(-1)
+            dc.DefaultValue = -1
             .Columns.Add(dc)
 
             dc = New DataColumn(FieldNames.SourceFacilityId, GetType(Integer))
-            dc.DefaultValue = CInt(-1)
+            dc.DefaultValue = -1
             .Columns.Add(dc)
 
             dc = New DataColumn(FieldNames.DestinationFacilityId, GetType(Integer))
-            dc.DefaultValue = CInt(-1)
+            dc.DefaultValue = -1
             .Columns.Add(dc)
 
             dc = New DataColumn(FieldNames.CustomerId, GetType(Integer))
-            dc.DefaultValue = CInt(-1)
+            dc.DefaultValue = -1
             .Columns.Add(dc)
 
             dc = New DataColumn(FieldNames.TransportCompanyId, GetType(Integer))
-            dc.DefaultValue = CInt(-1)
+            dc.DefaultValue = -1
             .Columns.Add(dc)
 
             dc = New DataColumn(FieldNames.Rate, GetType(Decimal))
-            dc.DefaultValue = CInt(0)
+            dc.DefaultValue = 0
             .Columns.Add(dc)
 
             dc = New DataColumn(FieldNames.FuelLevy, GetType(Decimal))
-            dc.DefaultValue = CInt(0)
+            dc.DefaultValue = 0
             .Columns.Add(dc)
 
             dc = New DataColumn(FieldNames.DeletedDate, GetType(Date))
@@ -2437,12 +2437,12 @@ Public Class FreightLeg
             .Columns.Add(dc)
 
             dc = New DataColumn(FieldNames.FreightLegInvoiceId, GetType(Integer))
-            dc.DefaultValue = CInt(-1)
+            dc.DefaultValue = -1
             .Columns.Add(dc)
 
             dc = New DataColumn(FieldNames.FreightLegNumber, GetType(Integer))
             ' 0 is rejected by ValidateRecord, so a number must be assigned before saving.
-            dc.DefaultValue = CInt(0)
+            dc.DefaultValue = 0
             .Columns.Add(dc)
 
         End With

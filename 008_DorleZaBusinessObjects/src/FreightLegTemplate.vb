@@ -1789,7 +1789,7 @@ Public Class FreightLegTemplate
             mbIsNew = CBool(CInt(mDataRow("FreightLegTemplateId")) = 0)
             ' The deleted state is derived from DeletedDate rather than read from the
             ' dictionary.
-            RecordIsDeleted = CBool(DeletedDate <> Constants.EmptyDateValue)
+            RecordIsDeleted = DeletedDate <> Constants.EmptyDateValue
 
         End Set
     End Property

@@ -59,7 +59,7 @@ Public Class FreshPlatformReportFilter
         Public Property Id(Optional ByVal arithOperator As String = "=") As Integer
             Get
 
-                Return GetFilterValue(TABLE_NAME, "FreshPlatformReportFilterId", CInt(0))
+                Return GetFilterValue(TABLE_NAME, "FreshPlatformReportFilterId", 0)
 
             End Get
             Set(value As Integer)
@@ -72,7 +72,7 @@ Public Class FreshPlatformReportFilter
         Public Property FreshPlatformReportConfigurationId(Optional ByVal arithOperator As String = "=") As Integer
             Get
 
-                Return GetFilterValue(TABLE_NAME, FreshPlatformReportFilter.DISPLAY_FIELDNAME, CInt(0))
+                Return GetFilterValue(TABLE_NAME, FreshPlatformReportFilter.DISPLAY_FIELDNAME, 0)
 
             End Get
             Set(value As Integer)
@@ -85,7 +85,7 @@ Public Class FreshPlatformReportFilter
         Public Property FreshPlatformReportFilterTypeId(Optional ByVal arithOperator As String = "=") As Integer
             Get
 
-                Return GetFilterValue(TABLE_NAME, "FreshPlatformReportFilterTypeId", CInt(0))
+                Return GetFilterValue(TABLE_NAME, "FreshPlatformReportFilterTypeId", 0)
 
             End Get
             Set(value As Integer)
@@ -98,7 +98,7 @@ Public Class FreshPlatformReportFilter
         Public Property FreshPlatformReportAttributeTypeId(Optional ByVal arithOperator As String = "=") As Integer
             Get
 
-                Return GetFilterValue(TABLE_NAME, "FreshPlatformReportAttributeTypeId", CInt(0))
+                Return GetFilterValue(TABLE_NAME, "FreshPlatformReportAttributeTypeId", 0)
 
             End Get
             Set(value As Integer)

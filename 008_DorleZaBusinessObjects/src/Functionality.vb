@@ -1229,7 +1229,7 @@ Imports System.Runtime.Serialization
 
 		Public Property Id(Optional ByVal arithOperator As String = "=") As Integer
 			Get
-				Return GetFilterValue(TABLE_NAME, "FunctionalityId", CInt(0))
+				Return GetFilterValue(TABLE_NAME, "FunctionalityId", 0)
 			End Get
 			Set(ByVal value As Integer)
 				SetFilter(TABLE_NAME, "FunctionalityId", System.Data.DbType.Int32, value, arithOperator)

@@ -1155,7 +1155,7 @@ Imports System.Data.SqlClient
                     MyBase.SetFilter(GrowingRegion.TABLE_NAME, "GrowingRegionId", DbType.Int32, value, arithOperator)
                 End Set
                 Get
-                    Return GetFilterValue(GrowingRegion.TABLE_NAME, "GrowingRegionId", CInt(0))
+                    Return GetFilterValue(GrowingRegion.TABLE_NAME, "GrowingRegionId", 0)
                 End Get
             End Property
 

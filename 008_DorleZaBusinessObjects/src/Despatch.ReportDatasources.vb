@@ -415,9 +415,9 @@ Partial Public Class Despatch
 
         If dt.Rows.Count > 0 Then
           'return quantity of Crates
-          Dim pct = (From row In dt
+          Dim crateQuantity = (From row In dt
                      Select (NzInt(row, "Quantity"))).Sum
-          Return pct
+          Return crateQuantity
         Else
           'No Crates for this invoice
           Return 0

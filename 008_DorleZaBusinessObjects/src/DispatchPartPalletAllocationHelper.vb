@@ -155,24 +155,24 @@ Public Class DispatchPartPalletAllocationHelper
   Private Sub AllocatePallet(allocationData As AllocationQuantity)
     Dim allocatePallet As New DespatchAllocatePartPallet(Me._sysArgs, Me._dbTrans)
     With allocatePallet
-      Dim argsa As New DespatchAllocatePartPallet.FilterArguments
-      argsa.DespatchId("=") = allocationData.DespatchId
-      argsa.PalletId("=") = allocationData.PalletId
-      argsa.ProductId("=") = allocationData.ProductId
-      argsa.SupplierId("=") = allocationData.SupplierId
-      argsa.PackDate("=") = allocationData.PackDate
-      argsa.HarvestDate("=") = allocationData.HarvestDate
+      Dim partPalletArgs As New DespatchAllocatePartPallet.FilterArguments
+      partPalletArgs.DespatchId("=") = allocationData.DespatchId
+      partPalletArgs.PalletId("=") = allocationData.PalletId
+      partPalletArgs.ProductId("=") = allocationData.ProductId
+      partPalletArgs.SupplierId("=") = allocationData.SupplierId
+      partPalletArgs.PackDate("=") = allocationData.PackDate
+      partPalletArgs.HarvestDate("=") = allocationData.HarvestDate
       Dim res As IMethodResult =
-        .OpenRecordByFilterArguments(argsa)
+        .OpenRecordByFilterArguments(partPalletArgs)
       If res.Result = IMethodResult.MethodResultStatus.Good Then
       Else
         .AddNew()
-        .DespatchId = argsa.DespatchId("=")
-        .PalletId = argsa.PalletId("=")
-        .ProductId = argsa.ProductId("=")
-        .SupplierId = argsa.SupplierId("=")
-        .PackDate = argsa.PackDate("=")
-        .HarvestDate = argsa.HarvestDate("=")
+        .DespatchId = partPalletArgs.DespatchId("=")
+        .PalletId = partPalletArgs.PalletId("=")
+        .ProductId = partPalletArgs.ProductId("=")
+        .SupplierId = partPalletArgs.SupplierId("=")
+        .PackDate = partPalletArgs.PackDate("=")
+        .HarvestDate = partPalletArgs.HarvestDate("=")
       End If
       ' Allocations with the same six keys add onto one record instead of creating another.
       .Quantity += allocationData.Quantity
@@ -187,15 +187,15 @@ Public Class DispatchPartPalletAllocationHelper
   Private Sub UnAllocatePallet(allocationData As AllocationQuantity)
     Dim allocatePallet As New DespatchAllocatePartPallet(Me._sysArgs, Me._dbTrans)
     With allocatePallet
-      Dim argsa As New DespatchAllocatePartPallet.FilterArguments
-      argsa.DespatchId("=") = allocationData.DespatchId
-      argsa.PalletId("=") = allocationData.PalletId
-      argsa.ProductId("=") = allocationData.ProductId
-      argsa.SupplierId("=") = allocationData.SupplierId
-      argsa.PackDate("=") = allocationData.PackDate
-      argsa.HarvestDate("=") = allocationData.HarvestDate
+      Dim partPalletArgs As New DespatchAllocatePartPallet.FilterArguments
+      partPalletArgs.DespatchId("=") = allocationData.DespatchId
+      partPalletArgs.PalletId("=") = allocationData.PalletId
+      partPalletArgs.ProductId("=") = allocationData.ProductId
+      partPalletArgs.SupplierId("=") = allocationData.SupplierId
+      partPalletArgs.PackDate("=") = allocationData.PackDate
+      partPalletArgs.HarvestDate("=") = allocationData.HarvestDate
       Dim res As IMethodResult =
-        .OpenRecordByFilterArguments(argsa)
+        .OpenRecordByFilterArguments(partPalletArgs)
       If res.Result = IMethodResult.MethodResultStatus.Good Then
       Else
         Throw New Exception("Could not find allocation record to unallocate pallet")

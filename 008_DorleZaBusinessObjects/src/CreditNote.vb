@@ -812,11 +812,11 @@ Partial Public Class CreditNote
 				Try
 
 					Dim dbCommand = SaveRecordDbCommandCreate(mDb, mbIsNew)
-					Dim rowsEffected = Torvovia.Core.Data.ExecuteNonQuery(mSysArgs, mDbTransaction, dbCommand)
+					Dim rowsAffected = Torvovia.Core.Data.ExecuteNonQuery(mSysArgs, mDbTransaction, dbCommand)
 					' The update's WHERE includes the stamp, so 0 rows means the row changed
 					' since it was read, or no longer exists. The caller must reopen the
 					' record, and nothing after this point runs.
-					If rowsEffected = 0 Then
+					If rowsAffected = 0 Then
 						ReOpenRequired = True
 						Return New MethodResult(IMethodResult.MethodResultStatus.ConcurrencyError)
 					End If
@@ -840,8 +840,8 @@ Partial Public Class CreditNote
 
 					' Every save that wrote a row queues this note's pallet lines for
 					' stored-cost reprocessing.
-					Dim spq = New BusinessObjectHelpers.StoredCostsProcessQueue(mSysArgs, mDbTransaction)
-					spq.QueueCreditNotePalletLines({CInt(ID)})
+					Dim costsQueue = New BusinessObjectHelpers.StoredCostsProcessQueue(mSysArgs, mDbTransaction)
+					costsQueue.QueueCreditNotePalletLines({CInt(ID)})
 
 					' Set only after all steps above succeed. From here on, saves update the
 					' row by this ID.
@@ -1126,8 +1126,8 @@ Partial Public Class CreditNote
 
 					' Cost reprocessing is queued for the deleted note, the same as after a
 					' save. ID here is the record opened above.
-					Dim spq = New BusinessObjectHelpers.StoredCostsProcessQueue(mSysArgs, mDbTransaction)
-					spq.QueueCreditNotePalletLines({CInt(ID)})
+					Dim costsQueue = New BusinessObjectHelpers.StoredCostsProcessQueue(mSysArgs, mDbTransaction)
+					costsQueue.QueueCreditNotePalletLines({CInt(ID)})
 
 					Return New MethodResult(IMethodResult.MethodResultStatus.Successful)
 
@@ -1168,11 +1168,11 @@ Partial Public Class CreditNote
 
 				Dim obj As New CreditNoteLine(mSysArgs, mDbTransaction)
 				Dim intConstraintCount As Integer = obj.RecordCountByCreditNoteId(value, Date.Now)
-				If CInt(intConstraintCount) > 0 Then CType(result, MethodResult).ErrorMessage &= c & " is currently assigned to " & intConstraintCount & " " & obj.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
+				If intConstraintCount > 0 Then CType(result, MethodResult).ErrorMessage &= c & " is currently assigned to " & intConstraintCount & " " & obj.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
 
 				Dim objCreditPallet As New CreditPallet(mSysArgs, mDbTransaction)
 				Dim intConstraintCountCreditPallet As Integer = objCreditPallet.RecordCountByCreditNoteId(value, Date.Now)
-				If CInt(intConstraintCountCreditPallet) > 0 Then CType(result, MethodResult).ErrorMessage &= c & " is currently assigned to " & intConstraintCountCreditPallet & " " & objCreditPallet.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
+				If intConstraintCountCreditPallet > 0 Then CType(result, MethodResult).ErrorMessage &= c & " is currently assigned to " & intConstraintCountCreditPallet & " " & objCreditPallet.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
 
 				' Errors block the delete even when ignoreWarnings is True; only the warning
 				' check is skipped.
@@ -1219,10 +1219,10 @@ Partial Public Class CreditNote
 			ObjInvoiceApproval.EnforceDelete = EnforceDelete
 			Dim filterargs As New InvoiceApproval.FilterArguments
 			With filterargs
-				' Approvals are matched on invoice type 2 and this note's ID. ID is read from
+				' Approvals are matched on the credit note invoice type and this note's ID. ID is read from
 				' the loaded record, not from the value argument, so the note must be opened
 				' first, as DeleteRecord does.
-				.InvoiceTypeId("=") = 2
+				.InvoiceTypeId("=") = InvoiceType.InvoiceTypeIndex.CreditNote
 				.InvoiceId("=") = ID
 				result = ObjInvoiceApproval.BulkDeleteRecordsByFilterArguments(filterargs, EnforceDelete)
 				If Not result.Result = IMethodResult.MethodResultStatus.Successful Then Return result
@@ -1965,9 +1965,9 @@ Partial Public Class CreditNote
 		If Me.CreditTypeId = Nothing Then _
 		errors.Add(New ValidateRecordResult("CreditTypeID", "Credit Type must be specified."))
 
-		' Entity address and facility are required only for credit type 1, and not when
+		' Entity address and facility are required only for stock return credits, and not when
 		' ForMultiOrder is set.
-		If Not ForMultiOrder And Me.CreditTypeId = 1 Then
+		If Not ForMultiOrder And Me.CreditTypeId = CreditType.CreditTypeIndex.StockReturn Then
 			If Me.EntityAddressId <= 0 Then _
 			errors.Add(New ValidateRecordResult("EntityAddressId", "Entity Address must be specified."))
 

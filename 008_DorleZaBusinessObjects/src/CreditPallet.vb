@@ -623,8 +623,8 @@ Implements DorleZa.Interfaces.IBulkTransactionClass
         ' CInt converts Nothing to 0, which fails here with a message. A value that cannot be
         ' converted to Integer throws instead.
         If CInt(value) = 0 Then ' 0 is not a valid id
-            Dim ano As New MethodResult(IMethodResult.MethodResultStatus.FAILURE, "Unable to open record where Id has not been specified.")
-            Return ano
+            Dim result As New MethodResult(IMethodResult.MethodResultStatus.FAILURE, "Unable to open record where Id has not been specified.")
+            Return result
         End If
         Dim args As New CreditPallet.FilterArguments
         With args
@@ -684,10 +684,10 @@ Implements DorleZa.Interfaces.IBulkTransactionClass
                 ' Nothing becomes DBNull.Value, so that column is set to NULL.
                 setValues.Add(If(x.Value, DBNull.Value))
             Next
-            Dim gs As String = String.Join(",", setClauses)
+            Dim setSql As String = String.Join(",", setClauses)
 
             Const updateString As String = "UPDATE CreditPallet" & " " & " SET "
-            Dim updateSql As String = updateString & gs
+            Dim updateSql As String = updateString & setSql
 
             ' Create Where Clause
             Dim whereSQL As String = CreateWhereFromArrayList(args)
@@ -855,7 +855,7 @@ Implements DorleZa.Interfaces.IBulkTransactionClass
                     Dim itm As Integer
                     ' Step 1: Insert new records
                     For Each itm In checkedValues
-                        Dim intItm As Integer = CType(itm, Integer)
+                        Dim intItm As Integer = itm
                         ' Skip if this is already a valid record for this ID                    
                         .ClearFilterParameters()
                         .CreditNoteId = intParentId
@@ -879,7 +879,7 @@ Implements DorleZa.Interfaces.IBulkTransactionClass
 
                     '  Step 2: Remove (delete) new records
                     For Each itm In unCheckedValues
-                        Dim intItm As Integer = CType(itm, Integer)
+                        Dim intItm As Integer = itm
 
                         .ClearFilterParameters()
                         .CreditNoteId = intParentId
@@ -1303,7 +1303,7 @@ Implements DorleZa.Interfaces.IBulkTransactionClass
         For Each newRow In resultTable.Rows
             newObject = New CreditPallet(mSysArgs, mDbTransaction)
             newObject.OpenRecordByDataRow(newRow)
-            objList.Add(CType(newObject, CreditPallet))
+            objList.Add(newObject)
         Next
         ' The results are held in memory. Further LINQ operators on the returned IQueryable do not
         ' run SQL.
@@ -1376,7 +1376,6 @@ Implements DorleZa.Interfaces.IBulkTransactionClass
 
         ' Only return one row per Id - so add extra 'GroupBy Statement' - check for Id, IdBeingThatThe Table Name
         Dim joinSql As String
-        Dim vals() As String
 
         Const MEMBER_JOINS As String = ""
 

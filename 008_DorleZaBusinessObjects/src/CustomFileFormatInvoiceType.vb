@@ -797,8 +797,8 @@ Public Class CustomFileFormatInvoiceType : Inherits BaseBusinessClass
 
         ' A separate instance is opened and saved, so this object's own row, OldId and stamp are
         ' left as they were.
-        Dim letItAllHangOut As New CustomFileFormatInvoiceType(mSysArgs, mDbTransaction)
-        Dim rslt As IMethodResult = letItAllHangOut.OpenRecord(value)
+        Dim record As New CustomFileFormatInvoiceType(mSysArgs, mDbTransaction)
+        Dim rslt As IMethodResult = record.OpenRecord(value)
         If rslt.Result <> IMethodResult.MethodResultStatus.Successful Then
             ' Failures are thrown as InvalidOperationException here rather than returned as a
             ' MethodResult.
@@ -807,9 +807,9 @@ Public Class CustomFileFormatInvoiceType : Inherits BaseBusinessClass
         ' Captured before DeletedDate is cleared on the next line, one minute earlier than the
         ' stored date. For example, a row deleted at 10:30 gives 10:29, so child rows deleted at
         ' the same moment compare as later than it.
-        Dim originalDeletionDate As DateTime = letItAllHangOut.DeletedDate.AddMinutes(-1)
-        letItAllHangOut.DeletedDate = Constants.EmptyDateValue
-        rslt = letItAllHangOut.SaveRecord
+        Dim originalDeletionDate As DateTime = record.DeletedDate.AddMinutes(-1)
+        record.DeletedDate = Constants.EmptyDateValue
+        rslt = record.SaveRecord
         If rslt.Result <> IMethodResult.MethodResultStatus.Successful Then
             Throw New InvalidOperationException(rslt.ErrorMessage)
         End If
@@ -842,7 +842,6 @@ Public Class CustomFileFormatInvoiceType : Inherits BaseBusinessClass
 
     Private Function CustomFileFormatInvoiceTypes(filterArgs As IFilterArguments) As IQueryable(Of CustomFileFormatInvoiceType)
         Dim resultList As New List(Of CustomFileFormatInvoiceType)
-        Dim sqlWhereClause As String
         Dim datTble As DataTable
         Dim newRecord As CustomFileFormatInvoiceType
         Dim strBasicSelect As String = _
@@ -1032,7 +1031,6 @@ Public Class CustomFileFormatInvoiceType : Inherits BaseBusinessClass
 
     Private Function ListAsCustomFileFormatInvoiceTypes(filterArgs As IFilterArguments) As List(Of CustomFileFormatInvoiceType)
         Dim CustomFileFormatInvoiceTypes As New List(Of CustomFileFormatInvoiceType)
-        Dim sqlWhereClause As String
         Dim datTble As DataTable
         Dim newRecord As CustomFileFormatInvoiceType
         Dim strBasicSelect As String = _

@@ -945,7 +945,7 @@ Public Class CustomerFile
     Public Function DeleteRecordsByFileObjectTypeId(ByVal value As Integer, ByVal bBroadCastEvents As Boolean,
                 ByVal bIgnoreWarnings As Boolean) As IMethodResult
         Dim objFilterArgs As CustomerFile.FilterArguments = GetDeleteFilterArguments()
-        objFilterArgs.FileObjectTypeId = CType(value, Integer)
+        objFilterArgs.FileObjectTypeId = value
         Return DeleteRecordsByFilterArguments(objFilterArgs, bBroadCastEvents, bIgnoreWarnings)
     End Function
 
@@ -1252,9 +1252,9 @@ Public Class CustomerFile
     Public Function ListAsCustomerFilesByOrderId(ByVal value As Integer, ByVal deletedDate As Date) As List(Of CustomerFile)
         Dim objFilterArgs As New CustomerFile.FilterArguments()
         objFilterArgs.DeletedDate(">=") = deletedDate
-        ' Type 2 is the one whose ObjectId FetchList joins to dbo.[Order], so value is an order
+        ' Order files are the ones whose ObjectId FetchList joins to dbo.[Order], so value is an order
         ' id.
-        objFilterArgs.FileObjectTypeId = 2
+        objFilterArgs.FileObjectTypeId = FileObjectType.FileObjectTypeIndex.Order
         objFilterArgs.ObjectId = value
         Return ListAsCustomerFiles(objFilterArgs)
     End Function

@@ -318,7 +318,7 @@ Public Class CustomerMobileProduct
         ' well, so nothing still refers to the source row's key.
         mbIsNew = True
         OldId = 0
-        mDataRow(FieldNames.CustomerMobileProductId) = CInt(0)
+        mDataRow(FieldNames.CustomerMobileProductId) = 0
     End Sub
 
     Public Overrides Function RecordExists(ByVal filterArgs As IFilterArguments) As Boolean
@@ -1198,7 +1198,7 @@ Public Class CustomerMobileProduct
     Public Function CustomerMobileProductsByDeletedDate(ByVal value As Date) As IQueryable(Of CustomerMobileProduct)
 
         Dim filterArgs As New FilterArguments
-        filterArgs.DeletedDate(">=") = CDate(value)
+        filterArgs.DeletedDate(">=") = value
         Return CustomerMobileProducts(filterArgs)
 
     End Function
@@ -1206,7 +1206,7 @@ Public Class CustomerMobileProduct
     Public Function ListAsDataTableByDeletedDate(ByVal value As Date) As DataTable
 
         Dim filterArgs As New FilterArguments
-        filterArgs.DeletedDate(">=") = CDate(value)
+        filterArgs.DeletedDate(">=") = value
         Return Me.ListAsDataTable(filterArgs)
 
     End Function
@@ -1214,7 +1214,7 @@ Public Class CustomerMobileProduct
     Public Function ListAsCustomerMobileProductsByDeletedDate(ByVal value As Date) As List(Of CustomerMobileProduct)
 
         Dim filterArgs As New FilterArguments
-        filterArgs.DeletedDate(">=") = CDate(value)
+        filterArgs.DeletedDate(">=") = value
         Return Me.ListAsCustomerMobileProducts(filterArgs)
 
     End Function
@@ -1222,7 +1222,7 @@ Public Class CustomerMobileProduct
     Public Function FetchListForComboControlByDeletedDate(ByVal value As Date) As DataTable
 
         Dim filterArgs As New FilterArguments
-        filterArgs.DeletedDate(">=") = CDate(value)
+        filterArgs.DeletedDate(">=") = value
         Return Me.FetchListForComboControl(filterArgs)
 
     End Function
@@ -1249,7 +1249,7 @@ Public Class CustomerMobileProduct
     Public Function RecordCountByDeletedDate(ByVal value As Date) As Integer
 
         Dim filterArgs As New FilterArguments
-        filterArgs.DeletedDate(">=") = CDate(value)
+        filterArgs.DeletedDate(">=") = value
         Return RecordCount(filterArgs)
 
     End Function
@@ -1335,7 +1335,7 @@ Public Class CustomerMobileProduct
         With mDataTable
             ' Column order matches FieldNames.ToArray and FieldNames.OpenRecordSelect. Keep all
             ' three in step when a column is added.
-            .Columns.Add(New DataColumn(FieldNames.CustomerMobileProductId, GetType(Integer)) With {.DefaultValue = CInt(0)})
+            .Columns.Add(New DataColumn(FieldNames.CustomerMobileProductId, GetType(Integer)) With {.DefaultValue = 0})
             ' Customer and product default to -1, which the Customer and Product properties treat
             ' as not chosen. SortOrder defaults to 0, which ValidateRecord rejects, so it must be
             ' set before saving.

@@ -885,7 +885,6 @@ Public Class CustomerPlan
                 End If
                 Return result
             Case Else
-                Dim parentObjectName As String = "Customer Plan"
                 Dim deleteCode As String = Me.ClassNameAsWords
                 Dim planLine As New CustomerPlanLine(mSysArgs, mDbTransaction)
                 ' Lines are counted with Date.Now as the date argument. With 3 lines the warning
@@ -1194,7 +1193,7 @@ Public Class CustomerPlan
                 myDataSet = mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
             Case Else
                 ' No fetch names are defined for local clients, so every call on that path throws.
-                Select Case CStr(fetchName)
+                Select Case fetchName
                     Case Else
                         Throw New SystemException("FetchName = " & fetchName & " is not supported for " & Me.GetType().Name)
                 End Select
@@ -1224,7 +1223,7 @@ Public Class CustomerPlan
             Case ISystemArguments.ClientTypeIndex.WebAPI, ISystemArguments.ClientTypeIndex.InternetAPI
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
             Case Else
-                Select Case CStr(fetchName)
+                Select Case fetchName
                     Case Else
                         errMsg = "FetchName = " & fetchName & " is not supported for " & Me.GetType().Name
                         Return False

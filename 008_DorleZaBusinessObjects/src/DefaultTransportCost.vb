@@ -1213,25 +1213,25 @@ Public Class DefaultTransportCost
     Public Function RecordCountByTransportCompanyId(ByVal value As Integer, ByVal deletedDate As DateTime) As Integer
         Dim filterArgs As New FilterArguments
         filterArgs.DeletedDate(">=") = deletedDate
-        filterArgs.TransportCompanyId("=") = CInt(value)
+        filterArgs.TransportCompanyId("=") = value
         Return RecordCount(filterArgs)
     End Function
     Public Function RecordCountBySourceFacilityId(ByVal value As Integer, ByVal deletedDate As DateTime) As Integer
         Dim filterArgs As New FilterArguments
         filterArgs.DeletedDate(">=") = deletedDate
-        filterArgs.SourceFacilityId("=") = CInt(value)
+        filterArgs.SourceFacilityId("=") = value
         Return RecordCount(filterArgs)
     End Function
     Public Function RecordCountByDestinationFacilityId(ByVal value As Integer, ByVal deletedDate As DateTime) As Integer
         Dim filterArgs As New FilterArguments
         filterArgs.DeletedDate(">=") = deletedDate
-        filterArgs.DestinationFacilityId("=") = CInt(value)
+        filterArgs.DestinationFacilityId("=") = value
         Return RecordCount(filterArgs)
     End Function
     Public Function RecordCountByCustomerId(ByVal value As Integer, ByVal deletedDate As DateTime) As Integer
         Dim filterArgs As New FilterArguments
         filterArgs.DeletedDate(">=") = deletedDate
-        filterArgs.CustomerId("=") = CInt(value)
+        filterArgs.CustomerId("=") = value
         Return RecordCount(filterArgs)
     End Function
     Public Function RecordCountByDeletedDate(ByVal value As DateTime) As Integer
@@ -1329,7 +1329,7 @@ Public Class DefaultTransportCost
             ' DestinationFacilityId. The other location is not filtered at all. For example,
             ' orderTypeId 1 with source 5, customer 12 and company 3 matches any record holding
             ' those three values, whatever its DestinationFacilityId.
-            If orderTypeId = 1 Then .CustomerId("=") = customerId Else .DestinationFacilityId("=") = destinationFacilityId
+            If orderTypeId = OrderType.OrderTypeIndex.Sale Then .CustomerId("=") = customerId Else .DestinationFacilityId("=") = destinationFacilityId
             .SourceFacilityId("=") = sourceFacilityId
             .TransportCompanyId("=") = transportCompanyId
         End With

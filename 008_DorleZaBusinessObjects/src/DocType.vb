@@ -455,7 +455,7 @@ Public Class DocType
                 parentIdAsInt = CInt(parentId)
 
                 filterArgs = New DocType.FilterArguments
-                With DirectCast(filterArgs, DocType.FilterArguments) 'Use local filter
+                With filterArgs 'Use local filter
 
                     'Items which are checked may only exist once so we must first check for existance and insert only if it does not exists
                     For index = 0 To checkedValues.Length - 1
@@ -688,7 +688,6 @@ Public Class DocType
         Dim result As IMethodResult
         Dim soapResult As IMethodResult
         Dim filterArgs As DocType.FilterArguments
-        Dim myDbTransaction As DbTransaction
 
 
         ' Only a boxed Integer 0 matches Equals(0). A zero held as another numeric type, or as
@@ -736,7 +735,7 @@ Public Class DocType
 
                     'Delete Primary and All Dependent Records
                     filterArgs = New DocType.FilterArguments
-                    With DirectCast(filterArgs, DocType.FilterArguments) 'Use local filter
+                    With filterArgs 'Use local filter
 
                         .ClearFilterParameters() 'Add filter parameters
                         .Id("=") = CInt(value)
@@ -878,7 +877,6 @@ Public Class DocType
     Private Function DocTypes(ByVal filterArgs As IFilterArguments) As IQueryable(Of DocType)
         Dim list As New List(Of DocType)
         Dim sql As String
-        Dim i As Integer
 
         Dim datTable As DataTable
         Dim dataRow As DataRow

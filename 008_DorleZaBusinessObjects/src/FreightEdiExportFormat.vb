@@ -604,7 +604,7 @@
 				Return methodResultWebService
 		End Select
         ' A parentId that cannot convert to Integer throws here, before any record is touched.
-        Dim paraentIdInt As Integer = CType(parentId, Integer)
+        Dim parentIdInt As Integer = CType(parentId, Integer)
         Dim f As New FreightEdiExportFormat.FilterArguments()
         With f
             Dim index As Integer
@@ -713,12 +713,12 @@
 		' The cast to SqlCommand throws unless the Database object builds SQL Server commands.
 		' Inserts only receive the timestamp. Updates also send the held value, so the WHERE
 		' clause can compare it.
-		Dim concurTimeStampParamx As System.Data.SqlClient.SqlParameter = CType(myDbCommand, System.Data.SqlClient.SqlCommand).Parameters.Add("@ConcurTimeStamp", System.Data.SqlDbType.Binary, 14)
+		Dim concurTimeStampParam As System.Data.SqlClient.SqlParameter = CType(myDbCommand, System.Data.SqlClient.SqlCommand).Parameters.Add("@ConcurTimeStamp", System.Data.SqlDbType.Binary, 14)
 		If bIsInsert Then
-			concurTimeStampParamx.Direction = ParameterDirection.Output
+			concurTimeStampParam.Direction = ParameterDirection.Output
 		Else
-			concurTimeStampParamx.Direction = ParameterDirection.InputOutput
-			concurTimeStampParamx.Value = Me.ConcurTimeStamp
+			concurTimeStampParam.Direction = ParameterDirection.InputOutput
+			concurTimeStampParam.Value = Me.ConcurTimeStamp
         End If
 
         'Need to include this when table has an auto increment field
@@ -1074,7 +1074,6 @@
 
                 Return mSysArgs.DalvaVanProvider.FetchDataSet(Me, fetchName, filterArgs)
         End Select
-        Dim xxx As String = fetchName
         Throw New SystemException("FetchName = " & fetchName & " is not supported for " & Me.GetType.Name)
     End Function
     ''' <summary>
@@ -1088,7 +1087,6 @@
 
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, methodName, szData, errmsg)
         End Select
-        Dim xxx As String = methodName
         errmsg = "MethodName = " & methodName & " is not supported for " & Me.GetType.Name
         Return False
     End Function
@@ -1102,7 +1100,6 @@
 
                 Return mSysArgs.DalvaVanProvider.PerformGenericOperation(Me, fetchName, dsData, errMsg)
         End Select
-        Dim xxx As String = fetchName
         errMsg = "FetchName = " & fetchName & " is not supported for " & Me.GetType.Name
         Return False
     End Function

@@ -1313,11 +1313,11 @@ Public Class Grader : Inherits BaseBusinessClass
         End If
 
 
-        Dim prtng As New PrintingStation(mSysArgs, mDbTransaction)
-        childCount = prtng.RecordCountByGraderId(CType(value, Integer), Date.Now)
+        Dim printingStationRecord As New PrintingStation(mSysArgs, mDbTransaction)
+        childCount = printingStationRecord.RecordCountByGraderId(CType(value, Integer), Date.Now)
 
         If childCount > 0 Then
-            Result.ErrorMessage &= childClassWords & " is currently assigned to " & childCount & " " & prtng.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
+            Result.ErrorMessage &= childClassWords & " is currently assigned to " & childCount & " " & printingStationRecord.ClassNameAsWords & " record(s), cannot delete" & vbCrLf
         End If
 
 
@@ -1496,11 +1496,11 @@ Public Class Grader : Inherits BaseBusinessClass
 
         Dim records As New List(Of Grader)
         Dim sql As String = "SELECT  GraderId, GraderCode, GraderDescription, DeletedDate, CreatedDateTime, ConcurTimeStamp, PackActivationRequired, FacilityId, ShowOnEvdaniaBintip, CommsMethodId, IpAddress, Port, StayConnectedToPrinters, WorkstationName, RecurringPackrun, PackrunCreationFrequencyId, PlantingId, BatchId, GraderTemplateId, PackrunTypeId, EnableDistanceFilling, EnableWeightAtPackjob, AutoPopulateReferenceOnBinFilling FROM [dbo].[Grader]"
-        Dim oderByList As String = String.Empty
+        Dim orderByList As String = String.Empty
         Dim datTable As DataTable
 
 
-        Using myDbCommand As Common.DbCommand = Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, sql, oderByList)
+        Using myDbCommand As Common.DbCommand = Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, sql, orderByList)
             datTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
         End Using
 
@@ -1711,11 +1711,11 @@ Public Class Grader : Inherits BaseBusinessClass
 
         Dim records As New List(Of Grader)
         Dim sql As String = "SELECT  GraderId, GraderCode, GraderDescription, DeletedDate, CreatedDateTime, ConcurTimeStamp, PackActivationRequired, FacilityId, ShowOnEvdaniaBintip, CommsMethodId, IpAddress, Port, StayConnectedToPrinters, WorkstationName, RecurringPackrun, PackrunCreationFrequencyId, PlantingId, BatchId, GraderTemplateId, PackrunTypeId, EnableDistanceFilling, EnableWeightAtPackjob, AutoPopulateReferenceOnBinFilling FROM [dbo].[Grader]"
-        Dim oderByList As String = String.Empty
+        Dim orderByList As String = String.Empty
         Dim datTable As DataTable
 
 
-        Using myDbCommand As Common.DbCommand = Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, sql, oderByList)
+        Using myDbCommand As Common.DbCommand = Torvovia.Core.Data.CreateCommand(mDb, mDbTransaction, filterArgs, sql, orderByList)
             datTable = Torvovia.Core.Data.ExecuteDataTable(mSysArgs, mDbTransaction, myDbCommand)
         End Using
 
@@ -2176,15 +2176,15 @@ Public Class Grader : Inherits BaseBusinessClass
         Dim packJobObject As New PackJob(sysArgs)
 
         Try
-            ' Packruns with status 1 that started before today are set to status 2 before
+            ' Current packruns that started before today are set to Completed before
             ' anything new is created. The day boundaries come from this machine's clock
             ' (Now), not the server date.
             packrunFilter.StartDateTime("<") = Now.StartOfDay()
             packrunFilter.DeletedDate(">=") = Now
-            packrunFilter.PackrunStatusId("=") = 1
+            packrunFilter.PackrunStatusId("=") = PackrunStatus.PackrunStatusIndex.Current
 
             For Each openPackrun As Packrun In packrunObject.ListAsPackruns(packrunFilter)
-                openPackrun.PackrunStatusId = 2
+                openPackrun.PackrunStatusId = PackrunStatus.PackrunStatusIndex.Completed
                 res = openPackrun.SaveRecord()
                 ' A single failed status save throws. The catch below turns it into the
                 ' method's result, so no new packruns are created on that run.

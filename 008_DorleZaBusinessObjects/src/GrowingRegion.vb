@@ -458,7 +458,7 @@ Imports System.Data.SqlClient
                         ' Work stops at the first failed save or delete. Records already processed
                         ' stay saved.
                         For i = 0 To checkedValues.Length - 1
-                            Dim spuId As Integer = CInt(checkedValues(i))
+                            Dim recordId As Integer = CInt(checkedValues(i))
                             .ClearFilterParameters()
                             If Not RecordExists(filterArgs) Then
                                 AddNew()
@@ -470,9 +470,9 @@ Imports System.Data.SqlClient
                         Next
 
                         For i = 0 To unCheckedValues.Length - 1
-                            Dim spuId As Integer = CInt(unCheckedValues(i))
+                            Dim recordId As Integer = CInt(unCheckedValues(i))
                             .ClearFilterParameters()
-                            .Id("=") = spuId
+                            .Id("=") = recordId
                             If RecordExists(filterArgs) Then
                                 ' EnforceDelete is left True on this instance after the loop, so
                                 ' later deletes through it skip the already-deleted shortcut.
@@ -716,15 +716,15 @@ Imports System.Data.SqlClient
                     Dim interClassName As String = Me.ClassNameAsWords
 
                     Dim interCnt As Integer
-                    Dim interilinkedPaymentPoolGrowingRegion As New PaymentPoolGrowingRegion(mSysArgs, mDbTransaction)
+                    Dim interlinkedPaymentPoolGrowingRegion As New PaymentPoolGrowingRegion(mSysArgs, mDbTransaction)
                     ' Counts use Date.Now, so links are counted as they stand on the client clock
                     ' at this moment.
-                    interCnt = interilinkedPaymentPoolGrowingRegion.RecordCountByGrowingRegionId(CInt(value), Date.Now)
-                    If interCnt > 0 Then errorResult.ErrorMessage &= interClassName & " is currently assigned to " & interCnt.ToString & " " & interilinkedPaymentPoolGrowingRegion.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
+                    interCnt = interlinkedPaymentPoolGrowingRegion.RecordCountByGrowingRegionId(CInt(value), Date.Now)
+                    If interCnt > 0 Then errorResult.ErrorMessage &= interClassName & " is currently assigned to " & interCnt.ToString & " " & interlinkedPaymentPoolGrowingRegion.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
 
-                    Dim interilinkedSupplier As New Supplier(mSysArgs, mDbTransaction)
-                    interCnt = interilinkedSupplier.RecordCountByGrowingRegionId(CInt(value), Date.Now)
-                    If interCnt > 0 Then errorResult.ErrorMessage &= interClassName & " is currently assigned to " & interCnt.ToString & " " & interilinkedSupplier.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
+                    Dim interlinkedSupplier As New Supplier(mSysArgs, mDbTransaction)
+                    interCnt = interlinkedSupplier.RecordCountByGrowingRegionId(CInt(value), Date.Now)
+                    If interCnt > 0 Then errorResult.ErrorMessage &= interClassName & " is currently assigned to " & interCnt.ToString & " " & interlinkedSupplier.ClassNameAsWords & " record(s), cannot delete" & vbNewLine
 
 
                     ' Any linked record adds an error and blocks the delete. This method adds no
@@ -1155,7 +1155,7 @@ Imports System.Data.SqlClient
                     MyBase.SetFilter(GrowingRegion.TABLE_NAME, "GrowingRegionId", DbType.Int32, value, arithOperator)
                 End Set
                 Get
-                    Return GetFilterValue(GrowingRegion.TABLE_NAME, "GrowingRegionId", CInt(0))
+                    Return GetFilterValue(GrowingRegion.TABLE_NAME, "GrowingRegionId", 0)
                 End Get
             End Property
 
